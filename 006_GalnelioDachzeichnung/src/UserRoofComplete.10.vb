@@ -1,0 +1,153 @@
+Imports Galnelio.Verschattung
+
+Partial Public Class UserRoofComplete
+    Inherits System.Windows.Forms.UserControl
+
+    Private Sub RoofFrame_LostFocus(sender As Object, e As System.EventArgs)
+        ' Arrow keys can move focus away from RoofFrame. If one is held or was pressed since the
+        ' last query (nonzero result), focus is taken back and an empty key is sent.
+        If RoofElemente.GetAsyncKeyState(Keys.Up) <> 0 Then
+            RoofFrame.Focus()
+            tasteSenden("")
+        ElseIf RoofElemente.GetAsyncKeyState(Keys.Down) <> 0 Then
+            RoofFrame.Focus()
+            tasteSenden("")
+        ElseIf RoofElemente.GetAsyncKeyState(Keys.Left) <> 0 Then
+            RoofFrame.Focus()
+            tasteSenden("")
+        ElseIf RoofElemente.GetAsyncKeyState(Keys.Right) <> 0 Then
+            RoofFrame.Focus()
+            tasteSenden("")
+        End If
+    End Sub
+
+    Private Sub RoofFrame_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+        ' The busy flag is cleared after the Try block, so it is reset even when an exception is
+        ' shown in the message box.
+        RaiseEvent WaitingStatusChanged(True)
+        Try
+            Me.Refresh()
+            RoofElemente1.Invalidate()
+            DrawCoordinate(True)
+        Catch ex As Exception
+            MsgBox("" & ex.Message & "" & ex.StackTrace)
+        End Try
+        RaiseEvent WaitingStatusChanged(False)
+    End Sub
+
+    Private Sub RoofFrame_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs)
+        RaiseEvent WaitingStatusChanged(True)
+        Try
+            Me.Refresh()
+            RoofElemente1.Invalidate()
+            DrawCoordinate(True)
+        Catch ex As Exception
+            MsgBox("" & ex.Message & "" & ex.StackTrace)
+        End Try
+        RaiseEvent WaitingStatusChanged(False)
+    End Sub
+
+    Private Sub RoofElemente1_AddModuleNichtVoll(sender As Object, e As System.EventArgs)
+        RaiseEvent addModuleNichtVoll(sender, e)
+    End Sub
+
+    Private Sub RoofElemente1_AddModuleVoll(sender As Object, e As System.EventArgs)
+        RaiseEvent addModuleVoll(sender, e)
+    End Sub
+
+    Private Sub RoofElemente1_ModulAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_anzahlModule As Integer, p_neuBerechnen As Boolean)
+        ' This passes both the count from RoofElemente1 and this control's overall total.
+        RaiseEvent eventModulAnzahlChanged(p_sender, p_e, p_anzahlModule, Me.AnzahlModuleGesamt, p_neuBerechnen)
+        doRaiseEventIShadyAnzahlChanged(p_sender, p_e)
+    End Sub
+
+    ''' <summary>
+    ''' Module count changes and roof object count changes both re-report the shading object count.
+    ''' </summary>
+    Private Sub doRaiseEventIShadyAnzahlChanged(p_sender As Object, p_e As System.EventArgs)
+        Dim liste As List(Of IShady) = RoofElemente1.getAllIShady()
+        Dim anzahl As Integer = 0
+        ' A missing list is reported as a count of 0.
+        If liste IsNot Nothing Then
+            anzahl = liste.Count
+        End If
+        RaiseEvent eventIShadyAnzahlChanged(p_sender, p_e, anzahl)
+    End Sub
+
+    Private Sub RoofElemente1_DachobjektAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_AnzahlDachobjekte As Integer)
+        RaiseEvent eventDachobjektAnzahlChanged(p_sender, p_e, p_AnzahlDachobjekte)
+        doRaiseEventIShadyAnzahlChanged(p_sender, p_e)
+    End Sub
+
+    Private Sub RoofElemente1_RoofpointPositionChanged(ByVal roofID As Integer, ByVal position As System.Drawing.PointF, ByVal neu As Boolean)
+        RaiseEvent RoofpointPositionChanged(roofID, position, neu)
+    End Sub
+
+    Private Sub RoofElemente1_RoofSelectedChanged(ByRef p_roofElemente As RoofElemente)
+        RaiseEvent RoofSelectedChanged(p_roofElemente)
+    End Sub
+
+    Private Sub RoofElemente1_SelectedModulChanged(ByRef sender As Controls.PVModul, e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
+        RaiseEvent SelectedModulChanged(sender, e, p_AnzahlSelectedPVModule)
+    End Sub
+
+    Private Sub RoofElemente1_SelectedDachobjektChanged(ByRef p_sender As Controls.Dachobjekt)
+        RaiseEvent SelectedPVDisturbObjectChanged(p_sender)
+    End Sub
+
+    Private Sub RoofElemente1_verschiebenNichtMoeglich()
+        RaiseEvent eventFehlerVerschieben()
+    End Sub
+
+    Private Sub RoofElemente1_WaitingStatusChanged(ByVal waiting As Boolean)
+        RaiseEvent WaitingStatusChanged(waiting)
+    End Sub
+
+    Private Sub RoofElemente1_ZoomFit(sender As Object, e As System.EventArgs)
+        zoomFit()
+    End Sub
+
+    Public Sub zoomFit()
+        RaiseEvent WaitingStatusChanged(True)
+        If Me.Zoomfaktor <> 0.0F Then
+            ' The factor is the reciprocal of the current scaling. For example, a Skalierung of
+            ' 2.0 passes 0.5 and a Skalierung of 0.5 passes 2.0.
+            zoomen(1.0F / RoofElemente1.Skalierung)
+        End If
+        RaiseEvent WaitingStatusChanged(False)
+    End Sub
+
+    Public Sub RoofElemente1_zoomIn(sender As Object, e As System.EventArgs)
+        zoomIn()
+    End Sub
+
+    Public Sub zoomIn()
+        RaiseEvent WaitingStatusChanged(True)
+        zoomen(1.25F)
+        RaiseEvent WaitingStatusChanged(False)
+    End Sub
+
+    Public Sub RoofElemente1_zoomOut(sender As Object, e As System.EventArgs)
+        zoomOut()
+    End Sub
+
+    Private Sub DachmodusChanged(sender As Object, e As System.EventArgs, p_dachmodus As enumDachModus)
+        RaiseEvent eventDachmodusChanged(sender, e, p_dachmodus)
+    End Sub
+
+    Public Sub zoomOut()
+        RaiseEvent WaitingStatusChanged(True)
+        ' 0.8 is the reciprocal of the 1.25 used by zoomIn (1.25 × 0.8 = 1).
+        zoomen(0.8F)
+        RaiseEvent WaitingStatusChanged(False)
+    End Sub
+
+    ''' <summary>
+    ''' The arguments are ByRef, so values set by handlers of evt_getValuesForMulticopySelection
+    ''' flow back to RoofElemente1.
+    ''' </summary>
+    Public Sub RoofElemente1_getValuesForMulticopySelection(ByVal sender As Object, e As System.EventArgs, ByRef anzahlX As Integer, ByRef anzahlY As Integer, ByRef abstandX As Single, ByRef abstandY As Single, ByRef aufXAchse As Boolean, ByRef aufYAchse As Boolean, ByRef periodischXAchse As Boolean, ByRef periodischYAchse As Boolean)
+        RaiseEvent evt_getValuesForMulticopySelection(sender, e, anzahlX, anzahlY, abstandX, abstandY, aufXAchse, aufYAchse, periodischXAchse, periodischYAchse)
+    End Sub
+
+End Class

@@ -1,0 +1,205 @@
+Imports ReportPrintingFramework
+Imports Galnelio
+Imports Galnelio.Api
+Imports Galnelio.Api.Impl
+Imports Galnelio.Api.ThreeD.ThreeDUnit
+Imports Galnelio.Solarteur.Forms
+Imports Galnelio.Validation.Validations
+Imports Galnelio.Helper.Image
+Imports Galnelio.Forms
+Imports Galnelio.Printing
+Imports Galnelio.Config.Enumerations
+Imports Galnelio.CAD
+
+Partial Public Class FrmAusdruckErweiterung
+    Inherits FrmBase
+
+    ''' <summary>
+    ''' Maps the slots 1 to 16 to their picture boxes. Any other index returns Nothing.
+    ''' </summary>
+    Private Function getPictureBoxByIndex(index As Integer) As Galnelio.Controls.PictureBox
+        Select Case index
+            Case 1
+                Return tbBild1
+            Case 2
+                Return tbBild2
+            Case 3
+                Return tbBild3
+            Case 4
+                Return tbBild4
+            Case 5
+                Return tbBild5
+            Case 6
+                Return tbBild6
+            Case 7
+                Return tbBild7
+            Case 8
+                Return tbBild8
+            Case 9
+                Return tbBild9
+            Case 10
+                Return tbBild10
+            Case 11
+                Return tbBild11
+            Case 12
+                Return tbBild12
+            Case 13
+                Return tbBild13
+            Case 14
+                Return tbBild14
+            Case 15
+                Return tbBild15
+            Case 16
+                Return tbBild16
+            Case Else
+                Return Nothing
+        End Select
+    End Function
+
+    Private Function getTextBoxByIndex(index As Integer) As Galnelio.Controls.TextBox
+        Select Case index
+            Case 1
+                Return tbBeschreibung1
+            Case 2
+                Return tbBeschreibung2
+            Case 3
+                Return tbBeschreibung3
+            Case 4
+                Return tbBeschreibung4
+            Case 5
+                Return tbBeschreibung5
+            Case 6
+                Return tbBeschreibung6
+            Case 7
+                Return tbBeschreibung7
+            Case 8
+                Return tbBeschreibung8
+            Case 9
+                Return tbBeschreibung9
+            Case 10
+                Return tbBeschreibung10
+            Case 11
+                Return tbBeschreibung11
+            Case 12
+                Return tbBeschreibung12
+            Case 13
+                Return tbBeschreibung13
+            Case 14
+                Return tbBeschreibung14
+            Case 15
+                Return tbBeschreibung15
+            Case 16
+                Return tbBeschreibung16
+            Case Else
+                Return Nothing
+        End Select
+    End Function
+
+    Private Sub PictureBox_Click(sender As Object, e As EventArgs)
+        Dim ofd As New OpenFileDialog
+        ofd.CheckFileExists = True
+        ofd.CheckPathExists = True
+        ofd.Filter = ""
+        ofd.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
+        ofd.Title = ""
+        If ofd.ShowDialog = DialogResult.OK Then
+            If ofd.FileName IsNot Nothing Then
+                ' If the file cannot be loaded as an image, the slot keeps its previous picture
+                ' and border.
+                Try
+                    Dim img As Image = Image.FromFile(ofd.FileName)
+                    ' Only images wider than 1024 or taller than 768 are scaled. For example,
+                    ' 2048x600 is scaled because its width alone exceeds the limit, while 1024x768
+                    ' is kept as is.
+                    If img.Width > 1024 OrElse img.Height > 768 Then
+                        img = resizeImage(img, 1024, 768)
+                    End If
+                    ' The sender is the clicked picture box, reached late-bound, so this handler
+                    ' must only be wired to picture boxes.
+                    sender.Image = img
+                    ' A missing border marks a filled slot. The delete handler restores
+                    ' FixedSingle to mark the slot empty again.
+                    sender.BorderStyle = BorderStyle.None
+                Catch ex As Exception
+
+                End Try
+            End If
+        End If
+
+    End Sub
+
+
+    Private Sub btnDelete_Click(sender As Object, e As EventArgs)
+        If ModMsgBox.MsgBox(KBB.getTranslation(""), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, System.String.Empty, 0UI, 0US, 0) = MsgBoxResult.Yes Then
+            Dim index As Integer = -1
+            ' Buttons are matched by their Name, so each delete button's name must stay unique.
+            Select Case sender.Name
+                Case btnDeleteBild1.Name
+                    index = 1
+                Case btnDeleteBild2.Name
+                    index = 2
+                Case btnDeleteBild3.Name
+                    index = 3
+                Case btnDeleteBild4.Name
+                    index = 4
+                Case btnDeleteBild5.Name
+                    index = 5
+                Case btnDeleteBild6.Name
+                    index = 6
+                Case btnDeleteBild7.Name
+                    index = 7
+                Case btnDeleteBild8.Name
+                    index = 8
+                Case btnDeleteBild9.Name
+                    index = 9
+                Case btnDeleteBild10.Name
+                    index = 10
+                Case btnDeleteBild11.Name
+                    index = 11
+                Case btnDeleteBild12.Name
+                    index = 12
+                Case btnDeleteBild13.Name
+                    index = 13
+                Case btnDeleteBild14.Name
+                    index = 14
+                Case btnDeleteBild15.Name
+                    index = 15
+                Case btnDeleteBild16.Name
+                    index = 16
+            End Select
+            ' A sender that matches no button leaves the index at -1. The lookup then returns
+            ' Nothing and the handler exits without changes.
+            Dim pbox As Galnelio.Controls.PictureBox = getPictureBoxByIndex(index)
+            If pbox Is Nothing Then Return
+            pbox.Image = Nothing
+            pbox.BorderStyle = BorderStyle.FixedSingle
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Prepares printing first, then raises StartPrinting while the wait cursor is shown.
+    ''' </summary>
+    Private Sub buPrintClick(ByVal sender As Object, ByVal e As EventArgs)
+        btnStartPrinting_Click()
+        Cursor = Cursors.WaitCursor
+        ' The True argument is passed to every StartPrinting handler, which runs before the cursor
+        ' is reset.
+        RaiseEvent StartPrinting(Me, e, True)
+        Cursor = Cursors.Default
+    End Sub
+
+    Private Sub buFrmBaseOk_Click(ByVal sender As Object, ByVal e As EventArgs)
+        btnStartPrinting_Click()
+    End Sub
+
+    Private Sub buFrmBaseClose_Click(ByVal sender As Object, ByVal e As EventArgs)
+    End Sub
+
+    Private Sub btnHelp_Click(sender As Object, e As EventArgs)
+        ' The notice is shown modeless, so the dialog stays usable. BringToFront keeps the notice
+        ' above the dialog.
+        Dim msgForm As New FrmMsgBox(Me, KBB.getTranslation(""), MsgBoxStyle.Information, "")
+        msgForm.Show()
+        msgForm.BringToFront()
+    End Sub
+End Class

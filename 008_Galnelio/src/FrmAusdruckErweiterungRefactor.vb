@@ -1,0 +1,4 @@
+Partial Public Class FrmAusdruckErweiterung
+    Inherits FrmBase
+
+End Class

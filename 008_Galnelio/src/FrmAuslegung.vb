@@ -1,0 +1,19 @@
+Partial Public Class FrmAuslegung
+  ''' <summary>
+  ''' Values are read once, after InitializeComponent creates the labels; later project changes
+  ''' won't refresh this dialog.
+  ''' </summary>
+  Public Sub New()
+
+    ' Dieser Aufruf ist für den Designer erforderlich.
+    InitializeComponent()
+
+    ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
+    labAnzahlWR.TextValue = ProjektClass.Leistungs_Faktor
+    labAnzahlModule.TextValue = ModPVscout.getAbriegelungsfaktor
+    labLeistungsverhaeltnis.TextValue = kombination.getGesamtPVLeistung_W(False)
+    labPR.TextValue = kombination.getLeistungsverhaeltnis_prozent(False, True, -1)
+    labGesamtLeistung.TextValue = kombination.getAnzahlPVModule(False)
+    labSpezErtrag.TextValue = kombination.getAnzahlWechselrichter
+  End Sub
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class FrmFotoaufmassCheck
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmKundendaten
+    Inherits FrmDatabase
+
+End Class

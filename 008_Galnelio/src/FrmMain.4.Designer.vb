@@ -1,0 +1,23 @@
+Partial Class FrmMain
+	Inherits System.Windows.Forms.Form
+
+	Friend WithEvents mIEinstellungenProgramm As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIEinstellungenProxy As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIEinstellungenProjekt As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIEinstellungenBenutzer As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIEinstellungenStueckliste As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIEinstellungenSepLanguage As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents mIEinstellungenLanguage As Galnelio.Controls.Menue.ToolStripMenuItemLanguageEntry
+	Friend WithEvents mIEinstellungenAnwenderdaten As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfe As Galnelio.Controls.Menue.ToolStripTopMenuItemLanguage
+	Friend WithEvents mIHilfeHandbuch As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeAufnahmebogen As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeAufnahmebogenErgaenzung As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeChangelog As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeInternetUpdate As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeLinks As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeLinksWebShop As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents mIHilfeLinksPVscoutInternetseite As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents miHilfeSupport As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+	Friend WithEvents miHilfeSupportTeamViewer As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+End Class

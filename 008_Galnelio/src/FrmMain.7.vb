@@ -1,0 +1,192 @@
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Auslegung
+Imports System.Windows.Forms
+Imports Galnelio.Forms
+Imports Galnelio
+Imports Galnelio.Sprache
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+
+    ''' <summary>
+    ''' Each menu handler does nothing unless the active MDI child is a roof drawing, so these
+    ''' commands are safe to invoke when another window or no window is active.
+    ''' </summary>
+    Private Sub menuDachzeichnungAnsichtSeite(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            ' The form and EventArgs.Empty are passed instead of the menu's sender and arguments.
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).ZoomDefault(Me, EventArgs.Empty)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungCut(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).cutUp()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungCopy(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).copyModule()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungPaste(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).pasteModule()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulAddLaengs(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleLaengs()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulAddQuer(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleQuer()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungHistoryPre(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            ' Undo and redo get the menu's own sender and arguments passed through.
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).HistoryPre(sender, e)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungHistoryBack(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).HistoryBack(sender, e)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungZoomIn(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            ' Zooming goes to the inner roof drawing, not to the child window itself.
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.ZoomIn(Me, EventArgs.Empty)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungZoomOut(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomOut(Me, EventArgs.Empty)
+        End If
+    End Sub
+
+    Private Sub calcVerschattungJahresschatten(ByVal p_sender As Object, ByVal p_e As EventArgs)
+        ' -1 asks for the whole-year calculation, where the monthly handler passes a month number.
+        Me.calcVerschattung(-1)
+    End Sub
+
+    ''' <summary>
+    ''' The extra month parameter means this cannot be attached directly as an EventHandler, so
+    ''' whoever wires it up has to supply the month.
+    ''' </summary>
+    Private Sub calcVerschattungMonatsschatten(ByVal p_sender As Object, ByVal p_e As EventArgs, ByVal p_WunschMonatNr As Integer)
+        Me.calcVerschattung(p_WunschMonatNr)
+    End Sub
+
+    ''' <summary>
+    ''' Clears the stored shading results of the roof behind the active child window, which can be a
+    ''' roof drawing or a string wiring view. With no child or any other kind of window, nothing is
+    ''' cleared.
+    ''' </summary>
+    Private Sub LoescheSchatten(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim objRoof As UserRoofComplete
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            objRoof = CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung
+        ElseIf Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.Auslegung.UserStrangverschaltung Then
+            ' From a string wiring view, the roof is reached through the layout's inverter, its
+            ' string circuit and that circuit's module area.
+            objRoof = CType(Me.ActiveMdiChild, GUI.Auslegung.UserStrangverschaltung).ActiveAuslegung.objWechselrichter.objParentStrSchaltung.ObjParentModuleArea
+        Else
+            objRoof = Nothing
+        End If
+
+        If objRoof Is Nothing Then
+            Exit Sub
+        End If
+
+        ' Each result is cleared on its own before the list is emptied, because emptying the list
+        ' only drops the references to the results.
+        For Each obj As UserModuleObstacle In objRoof.Verschaltung.lstVerschattungsergebnisse
+            obj.clear()
+        Next
+        objRoof.Verschaltung.lstVerschattungsergebnisse.Clear()
+        ' The wiring is rebuilt only from a roof drawing, and only when it has no current layout
+        ' or that layout's type is not "BackValue". Short-circuiting keeps a missing layout from
+        ' being read. From a string wiring view the results are cleared but the wiring is never
+        ' rebuilt.
+        If TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung AndAlso _
+            (CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung Is Nothing OrElse _
+             Not CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung.ObjWechselrichter.Strangverschaltung.Auslegungsart = "BackValue") Then
+            ' A wait cursor is shown while the wiring is rebuilt and reset to the default
+            ' afterwards.
+            Me.Cursor = Cursors.WaitCursor
+            objRoof.updateVerschaltung()
+            Me.Cursor = Cursors.Default
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The module count is passed on unchecked, so zero or negative values are left to the drawing
+    ''' to handle.
+    ''' </summary>
+    Private Sub menuDachzeichnungModulAnbauenLinks(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleLinks(p_anZahlAnzubauenderModule)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulAnbauenRechts(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleRechts(p_anZahlAnzubauenderModule)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulAnbauenUnten(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModulUnten(p_anZahlAnzubauenderModule)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulAnbauenOben(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleOben(p_anZahlAnzubauenderModule)
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulVerschiebenLinks(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulLinks()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulVerschiebenRechts(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulRechts()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulVerschiebenUnten(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulUnten()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulVerschiebenOben(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulOben()
+        End If
+    End Sub
+
+    Private Sub menuDachzeichnungModulDelete(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).lschModule()
+        End If
+    End Sub
+End Class

@@ -1,0 +1,8 @@
+Partial Public Class FrmPVSpeicher
+    Inherits Galnelio.Forms.FrmDatabase
+
+    Friend Shadows WithEvents pOverview As System.Windows.Forms.Panel
+    Friend Shadows WithEvents pEdit As System.Windows.Forms.Panel
+    Friend Shadows WithEvents pImportExport As System.Windows.Forms.Panel
+    Friend Shadows WithEvents pCopy As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmProgrammSetting
+    Inherits FrmBase
+
+End Class

@@ -1,0 +1,132 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmStandortPL
+    Inherits FrmBase
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+     Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmStandortPL))
+     Me.pSchneelastzonenkartePL = New Galnelio.Controls.PictureBox()
+     Me.pWindlastzonenkartePL = New Galnelio.Controls.PictureBox()
+     Me.labAktuelleZone = New Galnelio.Controls.Label()
+     Me.userRegisterkarten = New Galnelio.Controls.Navigation.Registerkarten()
+     Me.panDummyTop = New Galnelio.Controls.Panel()
+     CType(Me.pSchneelastzonenkartePL, System.ComponentModel.ISupportInitialize).BeginInit()
+     CType(Me.pWindlastzonenkartePL, System.ComponentModel.ISupportInitialize).BeginInit()
+     Me.panDummyTop.SuspendLayout()
+     Me.SuspendLayout()
+     '
+     'buFrmBaseOk
+     '
+     Me.buFrmBaseOk.Location = New System.Drawing.Point(233, 592)
+     '
+     'buFrmBaseClose
+     '
+     Me.buFrmBaseClose.BackgroundImage = CType(resources.GetObject("buFrmBaseClose.BackgroundImage"), System.Drawing.Image)
+     Me.buFrmBaseClose.Location = New System.Drawing.Point(357, 592)
+     '
+     'buFrmBaseApply
+     '
+     Me.buFrmBaseApply.Location = New System.Drawing.Point(-173, 204)
+     '
+     'pSchneelastzonenkartePL
+     '
+     Me.pSchneelastzonenkartePL.BackgroundImage = CType(resources.GetObject("pSchneelastzonenkartePL.BackgroundImage"), System.Drawing.Image)
+     Me.pSchneelastzonenkartePL.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+     Me.pSchneelastzonenkartePL.Cursor = System.Windows.Forms.Cursors.Default
+     Me.pSchneelastzonenkartePL.Location = New System.Drawing.Point(20, 25)
+     Me.pSchneelastzonenkartePL.Name = "pSchneelastzonenkartePL"
+     Me.pSchneelastzonenkartePL.Size = New System.Drawing.Size(431, 494)
+     Me.pSchneelastzonenkartePL.TabIndex = 3
+     Me.pSchneelastzonenkartePL.TabStop = False
+     Me.pSchneelastzonenkartePL.Visible = False
+     '
+     'pWindlastzonenkartePL
+     '
+     Me.pWindlastzonenkartePL.BackgroundImage = CType(resources.GetObject("pWindlastzonenkartePL.BackgroundImage"), System.Drawing.Image)
+     Me.pWindlastzonenkartePL.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+     Me.pWindlastzonenkartePL.Location = New System.Drawing.Point(20, 25)
+     Me.pWindlastzonenkartePL.Name = "pWindlastzonenkartePL"
+     Me.pWindlastzonenkartePL.Size = New System.Drawing.Size(431, 494)
+     Me.pWindlastzonenkartePL.TabIndex = 3
+     Me.pWindlastzonenkartePL.TabStop = False
+     Me.pWindlastzonenkartePL.Visible = False
+     '
+     'labAktuelleZone
+     '
+     Me.labAktuelleZone.BackColor = System.Drawing.Color.Transparent
+     Me.labAktuelleZone.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
+     Me.labAktuelleZone.ForeColor = System.Drawing.Color.Black
+     Me.labAktuelleZone.Location = New System.Drawing.Point(300, 40)
+     Me.labAktuelleZone.Name = "labAktuelleZone"
+     Me.labAktuelleZone.Size = New System.Drawing.Size(178, 23)
+     Me.labAktuelleZone.TabIndex = 27
+     Me.labAktuelleZone.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+     '
+     'userRegisterkarten
+     '
+     Me.userRegisterkarten.AllowDrop = True
+     Me.userRegisterkarten.BackgroundImage = CType(resources.GetObject("userRegisterkarten.BackgroundImage"), System.Drawing.Image)
+     Me.userRegisterkarten.Location = New System.Drawing.Point(0, 35)
+     Me.userRegisterkarten.MinimumSize = New System.Drawing.Size(300, 30)
+     Me.userRegisterkarten.Name = "userRegisterkarten"
+     Me.userRegisterkarten.ParentPanel = Me.panDummyTop
+     Me.userRegisterkarten.SelectedID = Nothing
+     Me.userRegisterkarten.Size = New System.Drawing.Size(722, 37)
+     Me.userRegisterkarten.TabIndex = 28
+     Me.userRegisterkarten.TextKey = Nothing
+     Me.userRegisterkarten.WithoutTextBG = System.Drawing.Color.Empty
+     '
+     'panDummyTop
+     '
+     Me.panDummyTop.BackColor = System.Drawing.Color.Transparent
+     Me.panDummyTop.Backcolor = System.Drawing.Color.Transparent
+     Me.panDummyTop.Controls.Add(Me.pWindlastzonenkartePL)
+     Me.panDummyTop.Controls.Add(Me.pSchneelastzonenkartePL)
+     Me.panDummyTop.Location = New System.Drawing.Point(0, 67)
+     Me.panDummyTop.Name = "panDummyTop"
+     Me.panDummyTop.Size = New System.Drawing.Size(473, 582)
+     Me.panDummyTop.TabIndex = 29
+     '
+     'FrmStandortPL
+     '
+     Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+     Me.ClientSize = New System.Drawing.Size(450, 625)
+     Me.Controls.Add(Me.labAktuelleZone)
+     Me.Controls.Add(Me.userRegisterkarten)
+     Me.Controls.Add(Me.panDummyTop)
+     Me.Name = "FrmStandortUK"
+     Me.Controls.SetChildIndex(Me.panDummyTop, 0)
+     Me.Controls.SetChildIndex(Me.buFrmBaseApply, 0)
+     Me.Controls.SetChildIndex(Me.buFrmBaseOk, 0)
+     Me.Controls.SetChildIndex(Me.buFrmBaseClose, 0)
+     Me.Controls.SetChildIndex(Me.userRegisterkarten, 0)
+     Me.Controls.SetChildIndex(Me.labAktuelleZone, 0)
+     CType(Me.pSchneelastzonenkartePL, System.ComponentModel.ISupportInitialize).EndInit()
+     CType(Me.pWindlastzonenkartePL, System.ComponentModel.ISupportInitialize).EndInit()
+     Me.panDummyTop.ResumeLayout(False)
+     Me.ResumeLayout(False)
+
+    End Sub
+   Friend WithEvents pSchneelastzonenkartePL As Galnelio.Controls.PictureBox
+   Friend WithEvents labAktuelleZone As Galnelio.Controls.Label
+   Friend WithEvents userRegisterkarten As Galnelio.Controls.Navigation.Registerkarten
+   Friend WithEvents pWindlastzonenkartePL As Galnelio.Controls.PictureBox
+   Friend WithEvents panDummyTop As Galnelio.Controls.Panel
+End Class

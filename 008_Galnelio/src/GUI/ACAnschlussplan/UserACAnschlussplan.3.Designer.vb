@@ -1,0 +1,8 @@
+Imports Galnelio
+
+Namespace GUI.ACAnschlussplan
+Partial Class UserACAnschlussplan
+    Inherits Galnelio.UserControl
+
+End Class
+End Namespace

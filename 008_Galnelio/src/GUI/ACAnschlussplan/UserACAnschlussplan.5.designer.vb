@@ -1,0 +1,6 @@
+Namespace GUI.ACAnschlussplan
+Partial Class UserACAnschlussplan
+    Inherits Galnelio.UserControl
+
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace GUI.Auslegung
+Partial Public Class UserAuslegungAlternative
+    Inherits UserAuslegung
+
+End Class
+End Namespace

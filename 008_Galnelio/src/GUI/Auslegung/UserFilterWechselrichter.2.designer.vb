@@ -1,0 +1,7 @@
+Namespace GUI.Auslegung
+Partial Class UserFilterWechselrichter
+    Inherits Galnelio.UserControl
+
+
+End Class
+End Namespace

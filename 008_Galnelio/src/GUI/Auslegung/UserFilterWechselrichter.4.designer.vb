@@ -1,0 +1,6 @@
+Namespace GUI.Auslegung
+Partial Class UserFilterWechselrichter
+    Inherits Galnelio.UserControl
+
+End Class
+End Namespace

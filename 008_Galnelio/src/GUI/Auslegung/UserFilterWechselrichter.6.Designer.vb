@@ -1,0 +1,10 @@
+Namespace GUI.Auslegung
+Partial Class UserFilterWechselrichter
+    Inherits Galnelio.UserControl
+
+#Region "Component Designer generated code"
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,7 @@
+Namespace GUI.Auslegung
+Partial Class UserFilterWechselrichter
+    Inherits Galnelio.UserControl
+    Implements Galnelio.Navigation.IControlUserMainFrame, Galnelio.Controls.IReloadable
+
+End Class
+End Namespace

@@ -1,0 +1,141 @@
+Imports GUI.Ribbon.Tabs
+Imports GUI.PVGenerator
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports Galnelio.Auslegung
+Imports Galnelio.Dachzeichnung.Drawing
+Imports System.Drawing.Imaging
+Imports Galnelio.Controls
+
+Namespace GUI.PVGenerator
+Partial Public Class UserDachZeichnung
+    Inherits Galnelio.UserControl
+    Implements Galnelio.Navigation.IControlUserMainFrame, IReloadable
+
+    ''' <summary>
+    ''' Berechnet die Gestellsysteme der Modulfelder.
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub GestellsystemeMitIModulfeldBerechnen()
+        Dim listeElemente As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
+
+        ' Runs before the clearing below. With no modules it returns without assigning
+        ' StatikModulfelder, so the loop further down iterates whatever it already held.
+        Me.erstelleStatischeModulfelder()
+
+        CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m = New List(Of PointF)
+        DirectCast(DatenDachzeichnung(RoofComplete), Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen = New List(Of Galnelio.Dachzeichnung.Data.Item)
+
+        'Schienen löschen
+        RoofComplete.RoofElements.ListeSchienen.Clear()
+
+        RoofComplete.RoofElements.RafterPoints.Clear()
+
+        RoofComplete.RoofElements.ListeBuegel.Clear()
+
+        RoofComplete.RoofElements.ListeVerblechungen.Clear()
+
+        RoofComplete.RoofElements.listeQuerlattung.Clear()
+
+        'Aktualisieren in der Auflistung
+        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).PosHorizontalePfeile.UpdateGrid()
+        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).PosVertikalePfeile.UpdateGrid()
+        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).ModulfeldInfoAluGrid.AktualisiereGrid()
+
+        ' For Obrotor, both temporary parts lists are reset on the base system and on the frame
+        ' system, so the new placement does not add to old counts.
+        If TypeOf DatenDachzeichnung(RoofComplete).Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+            'Temp Stueckliste loeschen
+            CType(CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStueckliste = New Dictionary(Of String, Double)
+            CType(CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
+            CType(DatenDachzeichnung(RoofComplete).Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStueckliste = New Dictionary(Of String, Double)
+            CType(DatenDachzeichnung(RoofComplete).Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
+        End If
+
+        ' A fresh list that every field adds its parts to during placement.
+        listeElemente = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+
+        For Each modulfeld As IModulFeld In StatikModulfelder
+            modulfeld.setzeGestellsystemInRoofelemente(Me.RoofComplete.RoofElements, listeElemente)
+        Next
+
+        ' Runs only after all fields have placed their parts.
+        Me.RoofComplete.RoofElements.ErstelleKzuLoecher(False)
+
+        RoofComplete.RoofElements.setzeDachBereichZurueckInnen(1)
+
+        RoofComplete.RoofElements.setzeBuegelSchienenToNothing()
+
+        ' Passed on only after the cleanup steps above.
+        Me.uebernehmeBedarfsliste(listeElemente)
+
+    End Sub
+
+    Private Sub erstelleStatischeModulfelder()
+        Dim daten = CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung)
+
+        If Me.RoofComplete.RoofElements.ListePVModule Is Nothing Then Return
+        If Me.RoofComplete.RoofElements.ListePVModule.Count = 0 Then Return
+
+        Dim gestellsystemhoehe As Double = 0
+        ' Only FixZ contributes a frame height; every other system passes 0.
+        If TypeOf daten.Gestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then
+            gestellsystemhoehe = CType(daten.Gestellsystem, PVscout.Gestellsystem.Calnovia.FixZ).GestellsystemHoehe.PositionVorderkante
+        End If
+
+        Dim modulfeldAusDachzeichnung As IModulFeld
+        ' CType throws if the frame system does not implement IModulFeld.
+        modulfeldAusDachzeichnung = CType(daten.Gestellsystem, IModulFeld)
+
+        ' Spacings are read in mm and passed in metres, e.g. 20 mm becomes 0.02. The True pair
+        ' comes first, then the False pair, each as vertical then horizontal.
+        StatikModulfelder = modulfeldAusDachzeichnung.erzeugeZusammenGefassteModulFelder(RoofComplete.RoofElements.ListePVModule,
+                                                                       daten.Gestellsystem.AbstandModuleVertikalLacgMM(True) / 1000,
+                                                                       daten.Gestellsystem.AbstandModuleHorizontalLacgMM(True) / 1000,
+                                                                       daten.Gestellsystem.AbstandModuleVertikalLacgMM(False) / 1000,
+                                                                       daten.Gestellsystem.AbstandModuleHorizontalLacgMM(False) / 1000,
+                                                                       RoofComplete, gestellsystemhoehe)
+    End Sub
+
+    Private Shared Function getSchienenFuerBedarfsliste(ByVal p_ListeSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_artderSchiene As enumArtDerSchiene) As List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem)
+        ' Counts rails of the given kind per length in mm. The sorted keys yield items in
+        ' ascending length, e.g. three 2400 mm rails and one 3100 mm rail give (0, 3, 2400) and
+        ' (0, 1, 3100). Lengths that differ by any fraction get separate entries.
+        Dim schienenAuflistung As New SortedDictionary(Of Decimal, Integer)
+
+        Dim einschienensamelen As Decimal
+
+        For Each schiene In p_ListeSchienen
+            If schiene.ArtDerSchiene = p_artderSchiene Then
+
+                einschienensamelen = 0
+                ' A horizontal rail's length is its bounds width, any other rail's is its height.
+                If schiene.istHorizontal Then
+                    einschienensamelen = CType(schiene.GetGraphicsPath_mm.GetBounds().Width, Decimal)
+                Else
+                    einschienensamelen = CType(schiene.GetGraphicsPath_mm.GetBounds().Height, Decimal)
+                End If
+
+                If schienenAuflistung.ContainsKey(einschienensamelen) Then
+                    Dim AnzSchiene = schienenAuflistung(einschienensamelen)
+
+                    schienenAuflistung(einschienensamelen) = AnzSchiene + 1
+                Else
+                    schienenAuflistung.Add(einschienensamelen, 1)
+                End If
+            End If
+        Next
+
+        Dim listeschienen As New List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem)
+
+        For Each einSamel In schienenAuflistung.Keys
+            Dim schienenPartliste As New Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem(0, schienenAuflistung(einSamel), einSamel)
+            listeschienen.Add(schienenPartliste)
+        Next
+
+        Return listeschienen
+    End Function
+
+End Class
+
+End Namespace

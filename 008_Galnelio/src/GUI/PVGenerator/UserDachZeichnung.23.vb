@@ -1,0 +1,211 @@
+Imports Galnelio.Controls
+Imports PVscout.Gestellsystem
+
+Namespace GUI.PVGenerator
+    Partial Public Class UserDachZeichnung
+        Inherits Galnelio.UserControl
+
+#Region "HAKEN PRO QUADRATMETER"
+
+        ''' <summary>
+        ''' Checks hooks per square metre for an RALLATIX rack. It only ever sets ret to False, so the
+        ''' caller must set it to True first. A passing check leaves ret and meldungen untouched.
+        ''' Zeichnung.Daten.Gestell must be a BasisGestellRallaTix, or the DirectCast throws
+        ''' InvalidCastException.
+        ''' </summary>
+        Private Sub HakenProQmPruefenRALLATIX(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
+            Dim sHaken As Integer
+            Dim sFlaeche, Qm As Double
+            Dim msg As StatusMonitor.Message
+            Dim msgobj As StatusMonitor.Objekt
+            Dim QmMessung As Double
+            Dim MfStat As StatischesModulfeld
+
+            ' Hooks are divided by the summed area of the static module fields, not by the whole
+            ' roof.
+            sFlaeche = 0
+            For Each MfStat In StatikModulfelder
+                sFlaeche += MfStat.Flaeche
+            Next
+            sHaken = 0
+            ' Anzahl Rafterpoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+                ' Only rafter points on free roof area count as hooks.
+                If rp.FreeRoofArea Then
+                    sHaken += 1
+                End If
+            Next
+            ' Anzahl Haken durch Dachfläche
+            Qm = sHaken / sFlaeche
+            ' Qm is a Double quotient: for example, 24 hooks over 12.5 m² gives 1.92. With zero
+            ' module area, 0 hooks gives NaN and any other count gives +Infinity. Both make the
+            ' comparison below false, so no message is added.
+            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).MaxHakenProQm)
+            ' Math.Round(Qm, 2) rounds halves to even. It only shapes the displayed value.
+            msg = New StatusMonitor.Message("",
+                String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
+                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+            msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
+            ' The comparison uses the unrounded Qm.
+            If QmMessung > Qm Then
+                meldungen.Add(msgobj)
+                ret = False
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Same check for a Calnovia rack. Zeichnung.Daten.Gestell must be a
+        ''' BasisGestellCalnovia.
+        ''' </summary>
+        Private Sub HakenProQmPruefenCalnovia(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
+            Dim sHaken As Integer
+            Dim sFlaeche, Qm As Double
+            Dim msg As StatusMonitor.Message
+            Dim msgobj As StatusMonitor.Objekt
+            Dim QmMessung As Double
+            Dim MfStat As StatischesModulfeld
+
+            sFlaeche = 0
+            For Each MfStat In StatikModulfelder
+                sFlaeche += MfStat.Flaeche
+            Next
+            sHaken = 0
+            ' Anzahl Rafterpoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+                If rp.FreeRoofArea Then
+                    sHaken += 1
+                End If
+            Next
+            ' Anzahl Haken durch Dachfläche
+            Qm = sHaken / sFlaeche
+            ' The rack's Dachneigung is synced to the drawing's pitch before MaxHakenProQm is
+            ' read. Reordering these steps would read the limit with the rack's old pitch. It is
+            ' written only when the values differ.
+            If DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung <> CDec(Zeichnung.Dachneigung) Then
+                DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung = CDec(Zeichnung.Dachneigung)
+            End If
+            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).MaxHakenProQm)
+            msg = New StatusMonitor.Message("",
+                String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
+                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+            msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
+            If QmMessung > Qm Then
+                meldungen.Add(msgobj)
+                ret = False
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Same check for an LANNELIA rack. Zeichnung.Daten.Gestell must be a BasisGestellLANNELIA.
+        ''' </summary>
+        Private Sub HakenProQmPruefenLANNELIA(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
+            Dim sHaken As Integer
+            Dim sFlaeche, Qm As Double
+            Dim msg As StatusMonitor.Message
+            Dim msgobj As StatusMonitor.Objekt
+            Dim QmMessung As Double
+            Dim MfStat As StatischesModulfeld
+
+            sFlaeche = 0
+            For Each MfStat In StatikModulfelder
+                sFlaeche += MfStat.Flaeche
+            Next
+            sHaken = 0
+            ' Anzahl Rafterpoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+                If rp.FreeRoofArea Then
+                    sHaken += 1
+                End If
+            Next
+            ' Anzahl Haken durch Dachfläche
+            Qm = sHaken / sFlaeche
+            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).MaxHakenProQm)
+            msg = New StatusMonitor.Message("",
+                String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
+                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+            msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
+            If QmMessung > Qm Then
+                meldungen.Add(msgobj)
+                ret = False
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Same check for a Lanvotra rack. Zeichnung.Daten.Gestell must be a BasisGestellLanvotra.
+        ''' </summary>
+        Private Sub HakenProQmPruefenLanvotra(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
+            Dim sHaken As Integer
+            Dim sFlaeche, Qm As Double
+            Dim msg As StatusMonitor.Message
+            Dim msgobj As StatusMonitor.Objekt
+            Dim QmMessung As Double
+            Dim MfStat As StatischesModulfeld
+
+            sFlaeche = 0
+            For Each MfStat In StatikModulfelder
+                sFlaeche += MfStat.Flaeche
+            Next
+            sHaken = 0
+            ' Anzahl Rafterpoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+                If rp.FreeRoofArea Then
+                    sHaken += 1
+                End If
+            Next
+            ' Anzahl Haken durch Dachfläche
+            Qm = sHaken / sFlaeche
+            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).MaxHakenProQm)
+            msg = New StatusMonitor.Message("",
+                String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
+                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+            msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
+            If QmMessung > Qm Then
+                meldungen.Add(msgobj)
+                ret = False
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Same check for a IXRATEC rack. Zeichnung.Daten.Gestell must be a BasisGestellIXRATEC, and
+        ''' Zeichnung.Daten must be a DatenDachzeichnung.
+        ''' </summary>
+        Private Sub HakenProQmPruefenIxratec(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
+            Dim sHaken As Integer
+            Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung
+            Dim sFlaeche, Qm As Double
+            Dim msg As StatusMonitor.Message
+            Dim msgobj As StatusMonitor.Objekt
+            Dim QmMessung As Double
+            Dim MfStat As StatischesModulfeld
+
+            sFlaeche = 0
+            For Each MfStat In StatikModulfelder
+                sFlaeche += MfStat.Flaeche
+            Next
+            sHaken = 0
+            ' Anzahl Rafterpoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+                If rp.FreeRoofArea Then
+                    sHaken += 1
+                End If
+            Next
+            dach = DirectCast(Zeichnung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung)
+            ' Anzahl Haken durch Dachfläche
+            Qm = sHaken / sFlaeche
+            ' The IXRATEC limit is looked up per roof form, so it is taken from the drawing's
+            ' Dachform.
+            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).MaxHakenProQm(dach.Dachform))
+            msg = New StatusMonitor.Message("",
+                String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
+                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+            msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
+            If QmMessung > Qm Then
+                meldungen.Add(msgobj)
+                ret = False
+            End If
+        End Sub
+
+#End Region
+
+    End Class
+End Namespace

@@ -1,0 +1,260 @@
+Imports System.Math
+Imports System.Drawing.Printing
+Imports Infragistics.Win.UltraWinGrid
+Imports Galnelio
+Imports Galnelio.Berechnung.Elektrik
+Imports ReportPrintingFramework
+Imports GUI.ModulPlan
+Imports Velterex
+Imports Velterex.Galnelio.Desktop.ModulPlan
+Imports Galnelio.CAD
+Imports Galnelio.CAD.AutoCAD
+
+Namespace GUI.PVGenerator
+Partial Public Class UserMenuDachzeichnung
+    Inherits Galnelio.UserControl
+
+#Region "Menüleiste aufbauen"
+
+    ''' <summary>
+    ''' Builds the menu bar of the roof drawing: images, captions, tooltips and click handlers, plus
+    ''' visibility by project data and licence. If a resource name is not found,
+    ''' GetManifestResourceStream returns Nothing and the Bitmap constructor throws. Any exception
+    ''' ends setup at that step, and the empty Catch hides it, so the items after that step keep
+    ''' their designer state. Run this only once per instance, because each AddHandler call adds
+    ''' another handler and a second run would fire every click twice.
+    ''' </summary>
+    Private Sub init_menuLeiste()
+        Try
+            ' The strip must take the control width before the gradient bitmap further down is
+            ' sized from MenuStrip.Width.
+            MenuStrip.Size = New System.Drawing.Size(Me.Width, MenuStrip.Size.Height)
+
+            ' Bearbeiten
+            menuItemCut.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.57.gif"))
+            AddHandler menuItemCut.Click, AddressOf menuItemCut_Click
+
+            AkkuNennleistungtoolStripTextBox.Text = GetStr(4770)
+
+            With m_btToolBarAzimuth
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.639.gif"))
+                .ToolTipText = GetStr(223566)
+            End With
+
+            ' Modul anbauen
+            With menuItemModulAnbauenLinks
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.305.gif"))
+                .Text = GetStr(223700)
+                .ToolTipText = GetStr(223700)
+                AddHandler .Click, AddressOf menuItemModulAnbauenLinks_Click
+            End With
+
+            With menuItemModulAnbauenRechts
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.308.gif"))
+                .Text = GetStr(223836)
+                .ToolTipText = GetStr(223836)
+                AddHandler .Click, AddressOf menuItemModulAnbauenRechts_Click
+            End With
+
+            With menuItemModulAnbauenOben
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.306.gif"))
+                .Text = GetStr(223970)
+                .ToolTipText = GetStr(223970)
+                AddHandler .Click, AddressOf menuItemModulAnbauenOben_Click
+            End With
+
+            With menuItemModulAnbauenUnten
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.307.gif"))
+                .Text = GetStr(224102)
+                .ToolTipText = GetStr(224102)
+                AddHandler .Click, AddressOf menuItemModulAnbauenUnten_Click
+            End With
+
+            With m_btAnsicht3DHaus
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.523.gif"))
+                .ToolTipText = GetStr(224308)
+            End With
+
+            ' Modul verschieben
+            With menuItemModulVerschiebenLinks
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.398.gif"))
+                .Text = GetStr(225880)
+                .ToolTipText = GetStr(225880)
+                AddHandler .Click, AddressOf menuItemModulVerschiebenLinks_Click
+            End With
+
+            With menuItemModulVerschiebenRechts
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.399.gif"))
+                .Text = GetStr(226034)
+                .ToolTipText = GetStr(226034)
+                AddHandler .Click, AddressOf menuItemModulVerschiebenRechts_Click
+            End With
+
+            With menuItemModulVerschiebenOben
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.395.gif"))
+                .Text = GetStr(226186)
+                .ToolTipText = GetStr(226186)
+                AddHandler .Click, AddressOf menuItemModulVerschiebenOben_Click
+            End With
+
+            With menuItemModulVerschiebenUnten
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.401.gif"))
+                .Text = GetStr(226336)
+                .ToolTipText = GetStr(226336)
+                AddHandler .Click, AddressOf menuItemModulVerschiebenUnten_Click
+            End With
+
+            ' Modul zeichnen
+            menuItemModulAddLaengs.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.302.gif"))
+            SetToolTipUndStatusMonitorLaengs(True)
+            AddHandler menuItemModulAddLaengs.Click, AddressOf menuItemModulAddLaengs_Click
+
+            menuItemModulAddQuer.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.304.gif"))
+            SetToolTipUndStatusMonitorQuer(True)
+            AddHandler menuItemModulAddQuer.Click, AddressOf menuItemModulAddQuer_Click
+
+            ' Verlauf
+            menuItemHistoryBack.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.HistoryBack.gif"))
+            AddHandler menuItemHistoryBack.Click, AddressOf menuItemHistoryBack_Click
+
+            menuItemHistoryPre.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.HistoryPre.gif"))
+            AddHandler menuItemHistoryPre.Click, AddressOf menuItemHistoryPre_Click
+
+            ' Ansicht
+            menuItemZoomPlus.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.46.gif"))
+            menuItemZoomPlus.ToolTipText = GetStr(226510)
+            AddHandler menuItemZoomPlus.Click, AddressOf menuItemZoomPlus_Click
+
+            menuItemZoomMinus.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.47.gif"))
+            AddHandler menuItemZoomMinus.Click, AddressOf menuItemZoomMinus_Click
+            menuItemZoomMinus.ToolTipText = GetStr(226570)
+
+            If IstDachansichtVerfuegbar() Then
+                m_btToolBarDach.Image = New Bitmap(My.Resources._165)
+                m_btToolBarDach.ToolTipText = GetStr(189550)
+            Else
+                ' The separator is hidden together with the button, so the bar does not show a
+                ' divider with nothing beside it.
+                m_btToolBarDach.Visible = False
+                toolStripSeparatorDach.Visible = False
+            End If
+
+            With menuItemModulAnsicht
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.330.gif"))
+                .ToolTipText = GetStr(226680)
+                AddHandler .Click, AddressOf menuItemModulAnsicht_Click
+            End With
+
+            With menuItemGestellsystemAnsicht
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.301.gif"))
+                .ToolTipText = GetStr(226822)
+                AddHandler .Click, AddressOf menuItemGestellsystemAnsicht_Click
+            End With
+
+            With menuItemStatikBerechnen
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.397.gif"))
+                .ToolTipText = GetStr(226946)
+                AddHandler .Click, AddressOf menuItemStatikBerechnen_Click
+            End With
+
+            ' Nennleistungsvorschlag
+            If IstAkkuVerfuegbar() AndAlso ModPVscout.g_projekt.Lastgangprofil <> String.Empty AndAlso ModPVscout.g_projekt.Lastgangprofil <> ModAllgemein.LastgangTyp.Keiner.ToString() Then
+                ' The battery proposal needs the battery feature and a load profile that is
+                ' neither empty nor LastgangTyp.Keiner.
+                With menuItemNennleistungsvorschlagBerechnen_mit_Akku
+                    .Visible = True
+                    .Enabled = True
+                    .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.301.gif"))
+                    .ToolTipText = GetStr(227068)
+                    AddHandler .Click, AddressOf menuItemNennleistungsvorschlagBerechnen_mit_Akku_Click
+                End With
+
+                ' The proposal without battery also needs its own feature check. If that check
+                ' fails, the item keeps its designer visibility and gets no handler.
+                If IstNennleistungsvorschlagVerfuegbar() Then
+                    With menuItemNennleistungsvorschlagBerechnen_ohne_Akku
+                        .Visible = True
+                        .Enabled = True
+                        .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.300.gif"))
+                        .ToolTipText = GetStr(227254)
+                        AddHandler .Click, AddressOf menuItemNennleistungsvorschlagBerechnen_ohne_Akku_Click
+                    End With
+                End If
+            Else
+                ' Hidden items keep their designer state. No handler is attached here.
+                menuItemNennleistungsvorschlagBerechnen_ohne_Akku.Visible = False
+                menuItemNennleistungsvorschlagBerechnen_mit_Akku.Visible = False
+            End If
+
+            ' This runs after the block above, so it can hide items that the block just showed.
+            ' Both values must be zero or below. For example, 0 kWp with a yearly consumption of
+            ' 3500 keeps the items visible. The click handlers stay attached while the items are
+            ' hidden.
+            If ModPVscout.g_projekt.GesamtNennleistungkWp <= 0 AndAlso ModPVscout.g_projekt.Jahresverbrauch <= 0 Then
+                menuItemNennleistungsvorschlagBerechnen_ohne_Akku.Visible = False
+                menuItemNennleistungsvorschlagBerechnen_mit_Akku.Visible = False
+            End If
+
+            ' Ziegelraster
+            If IstZiegelrasterVerfuegbar() AndAlso IstFreigeschaltet(AktiveLizenz()) Then
+                ' The tile grid needs the feature and an unlocked active licence. If either check
+                ' fails, the item and its separator are hidden.
+                With menuItemZiegelRaster
+                    .Visible = True
+                    .Enabled = True
+                    .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.181.png"))
+                    .ToolTipText = GetStr(225350)
+                    AddHandler .Click, AddressOf menuItemZiegelRaster_Click
+                End With
+                toolStripSeparatorZiegelRaster.Visible = True
+            Else
+                menuItemZiegelRaster.Visible = False
+                toolStripSeparatorZiegelRaster.Visible = False
+            End If
+
+            ' The wind rose is always shown, with no feature or licence check.
+            With menuItemWindrose
+                .Visible = True
+                .Enabled = True
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.252.gif"))
+                .ToolTipText = GetStr(225442)
+                AddHandler .Click, AddressOf menuItemWindrose_Click
+            End With
+
+            ' The gradient is painted only once, at the strip size it has now. Without the
+            ' gradient, the strip keeps its designer background.
+            If IstFarbverlaufAktiv() Then
+                ' ---Hintergrundbild----
+                Dim g As Graphics
+                ' Bild laden
+                Dim bmp As Bitmap = New Bitmap(MenuStrip.Width, MenuStrip.Height)
+
+                g = Graphics.FromImage(bmp)
+
+                Dim LGB As Drawing2D.LinearGradientBrush
+                ' With Vertical mode, the gradient runs from BackgroundColor at the top to
+                ' ContrastColor at the bottom.
+                LGB = New Drawing2D.LinearGradientBrush(New Rectangle(MenuStrip.Location, MenuStrip.Size), BackgroundColor, ContrastColor, Drawing2D.LinearGradientMode.Vertical)
+
+                g.FillRectangle(LGB, New Rectangle(MenuStrip.Location, MenuStrip.Size))
+
+                ' Stretch scales the fixed-size bitmap if the strip is resized later.
+                MenuStrip.BackgroundImageLayout = ImageLayout.Stretch
+                MenuStrip.BackgroundImage = bmp
+                ' ------- Hintergrundbild fertig ------
+
+                AkkuNennleistungtoolStripTextBox.BackColor = Color.White
+                ' Transparent labels let the gradient show behind them. The text box gets a solid
+                ' white background instead.
+                toolStripLabelAkku.BackColor = Color.Transparent
+                toolStripLabelNennleistung.BackColor = Color.Transparent
+            End If
+
+        Catch ex As Exception
+        End Try
+
+    End Sub
+#End Region
+
+End Class
+End Namespace

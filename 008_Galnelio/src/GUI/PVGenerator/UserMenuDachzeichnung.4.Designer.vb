@@ -1,0 +1,28 @@
+Namespace GUI.PVGenerator
+Partial Public Class UserMenuDachzeichnung
+    Inherits Galnelio.UserControl
+
+    Public Event eventMenuDachzeichnungCopy As eventMenuDachzeichnungCopyEventHandler
+    Public Event eventMenuDachzeichnungAnsichtSeite As eventMenuDachzeichnungAnsichtSeiteEventHandler
+    Public Event eventMenuDachzeichnungAnsichtModul As eventMenuDachzeichnungAnsichtModulEventHandler
+    Public Event eventMenuDachzeichnungAnsichtGestellsystem As eventMenuDachzeichnungAnsichtGestellsystemEventHandler
+    Public Event eventMenuDachzeichnungProperties As eventMenuDachzeichnungPropertiesEventHandler
+    Public Event eventMenuDachzeichnungHistoryBack As eventMenuDachzeichnungHistoryBackEventHandler
+    Public Event eventMenuDachzeichnungHistoryPre As eventMenuDachzeichnungHistoryPreEventHandler
+    Public Event eventMenuDachzeichnungModulAddLaengs As eventMenuDachzeichnungModulAddLaengsEventHandler
+    Public Event eventMenuDachzeichnungModulAddQuer As eventMenuDachzeichnungModulAddQuerEventHandler
+    Public Event eventMenuDachzeichnungStatik As eventMenuDachzeichnungStatikEventHandler
+    Public Event eventMenuDachzeichnungRasterEinblenden As eventMenuDachzeichnungRasterEinblendenEventHandler
+    Public Event eventMenuDachzeichnungRasterAusblenden As eventMenuDachzeichnungRasterAusblendenEventHandler
+    Public Event eventMenuDachzeichnungModulSelect As eventMenuDachzeichnungModulSelectEventHandler
+    Public Event eventMenuDachzeichnungModulDelete As eventMenuDachzeichnungModulDeleteEventHandler
+    Public Event eventMenuDachzeichnungIstStarfixIV As eventMenuDachzeichnungIstStarfixIVEventHandler
+    Public Event eventMenuDachzeichnungHoleGeneratorMontage As eventMenuDachzeichnungHoleGeneratorMontageEventHandler
+    Public Event eventMenuDachzeichnungSindModuleVorhandenUndStatikUngueltigOderDeaktiviert As eventMenuDachzeichnungSindModuleVorhandenUndStatikUngueltigOderDeaktiviertEventHandler Implements Galnelio.Navigation.IControlUserMainFrame.eventMenuDachzeichnungSindModuleVorhandenUndStatikUngueltigOderDeaktiviert
+    Public Event eventMenuDachzeichnungJahresschatten As eventMenuDachzeichnungJahresschattenEventHandler
+    Public Event eventMenuDachzeichnungMonatsschatten As eventMenuDachzeichnungMonatsschattenEventHandler
+    Public Event eventWaitingStatusChanged As eventWaitingStatusChangedEventHandler
+    Public Event eventLoescheSchatten As eventLoescheSchattenEventHandler
+    Public Event eventMenuDachzeichnungZiegelRaster As eventMenuDachzeichnungZiegelRasterEventHandler
+End Class
+End Namespace

@@ -1,0 +1,94 @@
+Namespace GUI.Service
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class UserWirtschaftlichkeitAusgabeFinanzierung
+    Inherits Galnelio.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.grpKennzahlen = New Galnelio.Controls.GroupBoxLanguage()
+        Me.labNotwenidigesEigekapital_Euro = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.TextBoxDescValueUnitLanguage1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.grpKennzahlen.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'grpKennzahlen
+        '
+        Me.grpKennzahlen.BackColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
+        Me.grpKennzahlen.Controls.Add(Me.labNotwenidigesEigekapital_Euro)
+        Me.grpKennzahlen.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpKennzahlen.DrawFooter = False
+        Me.grpKennzahlen.Location = New System.Drawing.Point(0, 0)
+        Me.grpKennzahlen.Margin = New System.Windows.Forms.Padding(0)
+        Me.grpKennzahlen.Name = "grpKennzahlen"
+        Me.grpKennzahlen.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.grpKennzahlen.Size = New System.Drawing.Size(460, 125)
+        Me.grpKennzahlen.TabIndex = 0
+        Me.grpKennzahlen.TextKey = "Financing"
+        '
+        'labNotwenidigesEigekapital_Euro
+        '
+        Me.labNotwenidigesEigekapital_Euro.AllowDrop = True
+        Me.labNotwenidigesEigekapital_Euro.Location = New System.Drawing.Point(11, 31)
+        Me.labNotwenidigesEigekapital_Euro.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen
+        Me.labNotwenidigesEigekapital_Euro.Name = "labNotwenidigesEigekapital_Euro"
+        Me.labNotwenidigesEigekapital_Euro.Size = New System.Drawing.Size(439, 23)
+        Me.labNotwenidigesEigekapital_Euro.TabIndex = 3
+        Me.labNotwenidigesEigekapital_Euro.TextKey = Nothing
+        Me.labNotwenidigesEigekapital_Euro.TextKeyDescription = "MinimumCapitalFinancing"
+        Me.labNotwenidigesEigekapital_Euro.TextKeyUnit = "UnitKey"
+        Me.labNotwenidigesEigekapital_Euro.TextKeyValue = ""
+        Me.labNotwenidigesEigekapital_Euro.TextValue = "200000"
+        Me.labNotwenidigesEigekapital_Euro.UseTextKey = False
+        Me.labNotwenidigesEigekapital_Euro.WidthDescription = 300
+        Me.labNotwenidigesEigekapital_Euro.WidthUnit = 60
+        Me.labNotwenidigesEigekapital_Euro.WidthValue = 75
+        '
+        'TextBoxDescValueUnitLanguage1
+        '
+        Me.TextBoxDescValueUnitLanguage1.AllgemeineHoehe = 23
+        Me.TextBoxDescValueUnitLanguage1.AllowDrop = True
+        Me.TextBoxDescValueUnitLanguage1.ForeColor = System.Drawing.Color.Black
+        Me.TextBoxDescValueUnitLanguage1.Location = New System.Drawing.Point(47, 55)
+        Me.TextBoxDescValueUnitLanguage1.Name = "TextBoxDescValueUnitLanguage1"
+        Me.TextBoxDescValueUnitLanguage1.PasswordChar = Global.Microsoft.VisualBasic.ChrW(0)
+        Me.TextBoxDescValueUnitLanguage1.Size = New System.Drawing.Size(310, 23)
+        Me.TextBoxDescValueUnitLanguage1.TabIndex = 2
+        Me.TextBoxDescValueUnitLanguage1.TextAlignment = System.Windows.Forms.HorizontalAlignment.Left
+        Me.TextBoxDescValueUnitLanguage1.TextKey = Nothing
+        Me.TextBoxDescValueUnitLanguage1.TextKeyValue = "TextBoxDescValueUnitLanguage1"
+        Me.TextBoxDescValueUnitLanguage1.TextUnit = "Sparkasse"
+        Me.TextBoxDescValueUnitLanguage1.WidthDescription = 150
+        '
+        'UserWirtschaftlichkeitAusgabeFinanzierung
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.Controls.Add(Me.grpKennzahlen)
+        Me.Name = "UserWirtschaftlichkeitAusgabeFinanzierung"
+        Me.Size = New System.Drawing.Size(460, 125)
+        Me.TextKey = "Financing"
+        Me.grpKennzahlen.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents grpKennzahlen As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents TextBoxDescValueUnitLanguage1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents labNotwenidigesEigekapital_Euro As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+
+End Class
+End Namespace

@@ -1,0 +1,8 @@
+Namespace GUI.Service
+
+Partial Class UserWirtschaftlichkeitsFinanzierung
+    Inherits Galnelio.UserControl
+
+End Class
+
+End Namespace

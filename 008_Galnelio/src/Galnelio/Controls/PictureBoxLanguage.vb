@@ -1,0 +1,59 @@
+Namespace Galnelio.Controls
+Partial Public Class PictureBoxLanguage
+    Implements Galnelio.Language.IControlMultiLanguage
+
+    Private m_ToolTipTextNummer As String
+
+    ''' <summary>
+    ''' Looks up the tooltip text again for the stored key, so it follows a change of interface
+    ''' language.
+    ''' </summary>
+    Public Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
+        Me.setToolTip(PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
+    End Sub
+
+    Public Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControl.TextKey
+        Get
+            ' The tooltip key is kept separately. This key always reads as empty, and assignments
+            ' are dropped.
+            Return String.Empty
+        End Get
+        Set(ByVal value As String)
+        End Set
+    End Property
+    ''' <summary>
+    ''' TextNummer des InfoTipps / QuickTip
+    ''' </summary>
+    <System.ComponentModel.Browsable(True)> _
+    <System.ComponentModel.Category("Galnelio")> _
+    <System.ComponentModel.Description("TextNummer des InfoTipps / QuickTip")> _
+    <System.ComponentModel.DefaultValue(GetType(String), "")> _
+    Public Property ToolTipTextNummer() As String
+        Get
+            Return m_ToolTipTextNummer
+        End Get
+        Set(ByVal value As String)
+            ' Unlike the inherited setter, a null or empty key is stored and still looked up.
+            m_ToolTipTextNummer = value
+            Me.setToolTip(PVscout.Sprache.Sprache.getText(value))
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Overridable, so subclasses can change how each tooltip set through this class is applied.
+    ''' </summary>
+    Public Overridable Overloads Sub setToolTip(ByVal p_str As String)
+        ModPVscout.SetToolTipConfig(Me, p_str)
+    End Sub
+
+    ''' <summary>
+    ''' Behandlung des Disposed-Eventes um das Control aus der Mehrsprachigkeit zu entfernen
+    ''' </summary>
+    Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As EventArgs)
+        If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
+            PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
+        End If
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,61 @@
+Namespace Galnelio.ERP
+    Public Module ERPConnetion
+        Private m_ERPAllowedList As Dictionary(Of String, Partner.ERPPartner) = New Dictionary(Of String, Partner.ERPPartner) From {
+            {"Quavitec", Partner.ERPPartner.QuavitecSharp},
+            {"sgs", Partner.ERPPartner.StepAhead},
+            {"Vellemex", Partner.ERPPartner.Vellemex}
+        }
+        Private m_Partner As Partner = New Partner()
+
+        Public Enum Parametertyp
+            Project
+            Order
+            guid
+            visibility
+            Lang
+            StammdatenFile
+        End Enum
+
+        Public Property Partner As Partner
+            Get
+                Return m_Partner
+            End Get
+            Set(value As Partner)
+                m_Partner = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Sets Partner only on an exact, case-sensitive key match. Otherwise the previous Partner
+        ''' stays. args must not be Nothing, as ContainsKey throws on a null key.
+        ''' </summary>
+        Public Function checkERPImportStart(ByVal args As String) As Boolean
+            If ERPFaehig() Then
+                If m_ERPAllowedList.ContainsKey(args) Then
+                    Partner = New Partner(m_ERPAllowedList(args))
+                    Return True
+                End If
+            End If
+            Return False
+        End Function
+
+
+        Public Function setVisibilityERPExportButtons() As Boolean
+            If ERPFaehig() Then
+                ' Detects the partner from the guid parameter while none is set. Only Vellemex and
+                ' StepAhead show the buttons.
+                If Partner.bem = Partner.ERPPartner.None Then
+                    checkERPImportStart(getNamedParameter(Parametertyp.guid))
+                End If
+                If (Partner.isVellemex()) Then
+                    Return True
+                ElseIf (Partner.isStepAhead()) Then
+                    Return True
+                End If
+            End If
+            Return False
+        End Function
+    End Module
+
+
+End Namespace

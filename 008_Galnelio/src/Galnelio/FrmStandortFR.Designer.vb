@@ -1,0 +1,136 @@
+Namespace Galnelio
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmStandortFR
+    Inherits FrmBase
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmStandortFR))
+        Me.pSchneelastzonenKarteFR = New Galnelio.Controls.PictureBox()
+        Me.pWindlastzonenKarteFR = New Galnelio.Controls.PictureBox()
+        Me.labAktuelleZone = New Galnelio.Controls.Label()
+        Me.userRegisterkarten = New Galnelio.Controls.Navigation.Registerkarten()
+        Me.panDummyTop = New Galnelio.Controls.Panel()
+        CType(Me.pSchneelastzonenKarteFR, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pWindlastzonenKarteFR, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.panDummyTop.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'buFrmBaseOk
+        '
+        Me.buFrmBaseOk.Location = New System.Drawing.Point(233, 592)
+        '
+        'buFrmBaseClose
+        '
+        Me.buFrmBaseClose.BackgroundImage = CType(resources.GetObject("buFrmBaseClose.BackgroundImage"), System.Drawing.Image)
+        Me.buFrmBaseClose.Location = New System.Drawing.Point(357, 592)
+        '
+        'buFrmBaseApply
+        '
+        Me.buFrmBaseApply.Location = New System.Drawing.Point(-173, 204)
+        '
+        'pSchneelastzonenKarteFR
+        '
+        Me.pSchneelastzonenKarteFR.BackgroundImage = CType(resources.GetObject("pSchneelastzonenKarteFR.BackgroundImage"), System.Drawing.Image)
+        Me.pSchneelastzonenKarteFR.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.pSchneelastzonenKarteFR.Cursor = System.Windows.Forms.Cursors.Default
+        Me.pSchneelastzonenKarteFR.Location = New System.Drawing.Point(20, 25)
+        Me.pSchneelastzonenKarteFR.Name = "pSchneelastzonenKarteFR"
+        Me.pSchneelastzonenKarteFR.Size = New System.Drawing.Size(431, 494)
+        Me.pSchneelastzonenKarteFR.TabIndex = 3
+        Me.pSchneelastzonenKarteFR.TabStop = False
+        Me.pSchneelastzonenKarteFR.Visible = False
+        '
+        'pWindlastzonenKarteFR
+        '
+        Me.pWindlastzonenKarteFR.BackgroundImage = CType(resources.GetObject("pWindlastzonenKarteFR.BackgroundImage"), System.Drawing.Image)
+        Me.pWindlastzonenKarteFR.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.pWindlastzonenKarteFR.Location = New System.Drawing.Point(20, 25)
+        Me.pWindlastzonenKarteFR.Name = "pWindlastzonenKarteFR"
+        Me.pWindlastzonenKarteFR.Size = New System.Drawing.Size(431, 494)
+        Me.pWindlastzonenKarteFR.TabIndex = 3
+        Me.pWindlastzonenKarteFR.TabStop = False
+        Me.pWindlastzonenKarteFR.Visible = False
+        '
+        'labAktuelleZone
+        '
+        Me.labAktuelleZone.BackColor = System.Drawing.Color.Transparent
+        Me.labAktuelleZone.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
+        Me.labAktuelleZone.ForeColor = System.Drawing.Color.Black
+        Me.labAktuelleZone.Location = New System.Drawing.Point(300, 40)
+        Me.labAktuelleZone.Name = "labAktuelleZone"
+        Me.labAktuelleZone.Size = New System.Drawing.Size(178, 23)
+        Me.labAktuelleZone.TabIndex = 27
+        Me.labAktuelleZone.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'userRegisterkarten
+        '
+        Me.userRegisterkarten.AllowDrop = True
+        Me.userRegisterkarten.BackgroundImage = CType(resources.GetObject("userRegisterkarten.BackgroundImage"), System.Drawing.Image)
+        Me.userRegisterkarten.Location = New System.Drawing.Point(0, 35)
+        Me.userRegisterkarten.MinimumSize = New System.Drawing.Size(300, 30)
+        Me.userRegisterkarten.Name = "userRegisterkarten"
+        Me.userRegisterkarten.ParentPanel = Me.panDummyTop
+        Me.userRegisterkarten.SelectedID = Nothing
+        Me.userRegisterkarten.Size = New System.Drawing.Size(722, 37)
+        Me.userRegisterkarten.TabIndex = 28
+        Me.userRegisterkarten.TextKey = Nothing
+        Me.userRegisterkarten.WithoutTextBG = System.Drawing.Color.Empty
+        '
+        'panDummyTop
+        '
+        Me.panDummyTop.BackColor = System.Drawing.Color.Transparent
+        Me.panDummyTop.Backcolor = System.Drawing.Color.Transparent
+        Me.panDummyTop.Controls.Add(Me.pWindlastzonenKarteFR)
+        Me.panDummyTop.Controls.Add(Me.pSchneelastzonenKarteFR)
+        Me.panDummyTop.Location = New System.Drawing.Point(0, 67)
+        Me.panDummyTop.Name = "panDummyTop"
+        Me.panDummyTop.Size = New System.Drawing.Size(473, 582)
+        Me.panDummyTop.TabIndex = 29
+        '
+        'FrmStandortFR
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.ClientSize = New System.Drawing.Size(472, 625)
+        Me.Controls.Add(Me.labAktuelleZone)
+        Me.Controls.Add(Me.userRegisterkarten)
+        Me.Controls.Add(Me.panDummyTop)
+        Me.Name = "FrmStandortFR"
+        Me.Controls.SetChildIndex(Me.panDummyTop, 0)
+        Me.Controls.SetChildIndex(Me.buFrmBaseApply, 0)
+        Me.Controls.SetChildIndex(Me.buFrmBaseOk, 0)
+        Me.Controls.SetChildIndex(Me.buFrmBaseClose, 0)
+        Me.Controls.SetChildIndex(Me.userRegisterkarten, 0)
+        Me.Controls.SetChildIndex(Me.labAktuelleZone, 0)
+        CType(Me.pSchneelastzonenKarteFR, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pWindlastzonenKarteFR, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.panDummyTop.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents pSchneelastzonenKarteFR As Galnelio.Controls.PictureBox
+    Friend WithEvents labAktuelleZone As Galnelio.Controls.Label
+    Friend WithEvents userRegisterkarten As Galnelio.Controls.Navigation.Registerkarten
+    Friend WithEvents pWindlastzonenKarteFR As Galnelio.Controls.PictureBox
+    Friend WithEvents panDummyTop As Galnelio.Controls.Panel
+
+End Class
+End Namespace

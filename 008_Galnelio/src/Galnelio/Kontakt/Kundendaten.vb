@@ -1,0 +1,319 @@
+Imports System.Xml
+Imports System.Xml.Serialization
+Imports Galnelio.Helper.XML
+Imports System.Drawing
+
+Namespace Galnelio.Kontakt
+    ''' <summary>
+    ''' Customer profile on top of Kontakt. It is read and written as XML by hand, and can be copied
+    ''' and compared field by field.
+    ''' </summary>
+    Public Class Kundendaten
+        Inherits Kontakt
+
+        Private m_Kundennummer As String
+        Private m_Internet As String
+        Private m_Bankverbindung1 As String
+        Private m_Bankverbindung2 As String
+        Private m_Bankverbindung3 As String
+        Private m_Bankverbindung4 As String
+        Private m_HRB As String
+        Private m_UStID As String
+        Private m_Logo As Bitmap
+        Private m_Beschreibung As String
+        Private m_LandISO As String
+
+#Region "XML Serialisation"
+
+        ''' <summary>
+        ''' Returning Nothing is the usual answer for IXmlSerializable; the element layout is
+        ''' defined only by ReadXml and WriteXml.
+        ''' </summary>
+        Public Overrides Function GetSchema() As Xml.Schema.XmlSchema
+            Return Nothing
+        End Function
+
+        ''' <summary>
+        ''' Reads child elements by name, so their order in the file does not matter. Unknown
+        ''' elements are consumed and dropped.
+        ''' </summary>
+        Public Overrides Sub ReadXml(ByVal reader As System.Xml.XmlReader)
+            Dim strEndElementName As String
+            Try
+                ' A self-closing element has no children and no end tag, so it is consumed here.
+                ' Otherwise the reader would be left on it.
+                If reader.IsEmptyElement Then
+                    reader.ReadElementString()
+                    Return
+                End If
+
+                Dim strElementName As String = CStr(reader.LocalName)
+                reader.ReadStartElement(strElementName)
+
+                ' Stops at the end tag of the element this call started on; nested elements with
+                ' other names do not end the loop.
+                Do Until reader.LocalName = strElementName And reader.NodeType = XmlNodeType.EndElement
+                    If reader.NodeType = XmlNodeType.Element Then
+
+                        strEndElementName = CStr(reader.LocalName)
+
+                        Select Case strEndElementName
+
+                            Case "BASE_ELEMENT"
+                                ' The base part is read by Kontakt from inside this element.
+                                MyBase.ReadXml(reader)
+                            Case "KUNDENNUMMER"
+                                Kundennummer = CStr(reader.ReadElementString())
+                            Case "INTERNET"
+                                Internet = CStr(reader.ReadElementString())
+                            Case "BANKVERBINDUNG1"
+                                Bankverbindung1 = CStr(reader.ReadElementString())
+                            Case "BANKVERBINDUNG2"
+                                Bankverbindung2 = CStr(reader.ReadElementString())
+                            Case "BANKVERBINDUNG3"
+                                Bankverbindung3 = CStr(reader.ReadElementString())
+                            Case "BANKVERBINDUNG4"
+                                Bankverbindung4 = CStr(reader.ReadElementString())
+                            Case "HRB"
+                                HRB = CStr(reader.ReadElementString())
+                            Case "UST_ID"
+                                UStID = CStr(reader.ReadElementString())
+                            Case "BESCHREIBUNG"
+                                Beschreibung = CStr(reader.ReadElementString())
+                            Case "LOGO"
+                                Logo = CType(XMLStringToImage(CStr(reader.ReadElementString())), Bitmap)
+                            Case "LANDISO"
+                                ' Sets the field directly; the LandISO property stores the same
+                                ' field, so the result is the same.
+                                m_LandISO = CStr(reader.ReadElementString())
+                            Case Else
+                                reader.ReadElementString()
+                        End Select
+
+                    Else
+                        ' Skips whitespace, text and other non-element nodes. If the stream ends
+                        ' before the closing tag, the method returns and keeps the fields read so
+                        ' far.
+                        If Not reader.Read() Then
+                            Exit Sub
+                        End If
+                    End If
+                Loop
+
+                reader.ReadEndElement()
+
+            Catch ex As Exception
+                ' Any read error is only written to the console and not rethrown. The object keeps
+                ' whatever fields were set before the error.
+                Console.WriteLine(My.Resources.FEHLER & ex.Message & Chr(10) & ex.StackTrace)
+            End Try
+
+        End Sub
+
+
+        ''' <summary>
+        ''' The base part is written first. A field that is Nothing is written as an empty element
+        ''' and comes back as "".
+        ''' </summary>
+        Public Overrides Sub WriteXml(ByVal writer As System.Xml.XmlWriter)
+
+            MyBase.WriteXml(writer)
+            writer.WriteElementString("KUNDENNUMMER", Kundennummer)
+            writer.WriteElementString("INTERNET", Internet)
+            writer.WriteElementString("BANKVERBINDUNG1", Bankverbindung1)
+            writer.WriteElementString("BANKVERBINDUNG2", Bankverbindung2)
+            writer.WriteElementString("BANKVERBINDUNG3", Bankverbindung3)
+            writer.WriteElementString("BANKVERBINDUNG4", Bankverbindung4)
+            writer.WriteElementString("HRB", HRB)
+            writer.WriteElementString("UST_ID", UStID)
+            writer.WriteElementString("BESCHREIBUNG", Beschreibung)
+            writer.WriteElementString("LOGO", Galnelio.Helper.XML.ImageToXMLString(Logo))
+            writer.WriteElementString("LANDISO", m_LandISO)
+        End Sub
+
+#End Region
+
+#Region "Properties"
+
+        Public Property Kundennummer() As String
+            Get
+                Return m_Kundennummer
+            End Get
+            Set(ByVal Value As String)
+                m_Kundennummer = Value
+
+            End Set
+        End Property
+
+        Public Property Internet() As String
+            Get
+                Return m_Internet
+            End Get
+            Set(ByVal Value As String)
+                m_Internet = Value
+
+            End Set
+        End Property
+
+        Public Property Bankverbindung1() As String
+            Get
+                Return m_Bankverbindung1
+            End Get
+            Set(ByVal Value As String)
+                m_Bankverbindung1 = Value
+
+            End Set
+        End Property
+
+        Public Property Bankverbindung2() As String
+            Get
+                Return m_Bankverbindung2
+            End Get
+            Set(ByVal Value As String)
+                m_Bankverbindung2 = Value
+
+            End Set
+        End Property
+
+        Public Property Bankverbindung3() As String
+            Get
+                Return m_Bankverbindung3
+            End Get
+            Set(ByVal Value As String)
+                m_Bankverbindung3 = Value
+
+            End Set
+        End Property
+
+        Public Property Bankverbindung4() As String
+            Get
+                Return m_Bankverbindung4
+            End Get
+            Set(ByVal Value As String)
+                m_Bankverbindung4 = Value
+
+            End Set
+        End Property
+
+        Public Property HRB() As String
+            Get
+                Return m_HRB
+            End Get
+            Set(ByVal Value As String)
+                m_HRB = Value
+
+            End Set
+        End Property
+
+        Public Property UStID() As String
+            Get
+                Return m_UStID
+            End Get
+            Set(ByVal Value As String)
+                m_UStID = Value
+
+            End Set
+        End Property
+        Public Property Logo() As Bitmap
+            Get
+                Return m_Logo
+            End Get
+            Set(ByVal Value As Bitmap)
+                m_Logo = Value
+
+            End Set
+        End Property
+
+        Public Property Beschreibung() As String
+            Get
+                Return m_Beschreibung
+            End Get
+            Set(ByVal Value As String)
+                m_Beschreibung = Value
+
+            End Set
+        End Property
+
+        Public Property LandISO() As String
+            Get
+                Return Me.m_LandISO
+            End Get
+            Set(ByVal Value As String)
+                Me.m_LandISO = Value
+            End Set
+        End Property
+
+#End Region
+
+#Region "Functions"
+
+        ''' <summary>
+        ''' Returns Nothing instead of throwing if building or copying the new instance fails.
+        ''' </summary>
+        Public Shadows Function Copy() As Kundendaten
+            Try
+                Dim newParent As New Kundendaten
+                Me.CopyTo(CObj(newParent), False)
+                Return newParent
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' Does nothing unless the target is a Kundendaten; otherwise it hands the target to
+        ''' Kontakt.CopyTo.
+        ''' </summary>
+        Public Overrides Sub CopyTo(ByRef p_obj As Object, ByVal onlyBaseClass As Boolean)
+            Dim neuesObjekt As Kundendaten
+            neuesObjekt = TryCast(p_obj, Kundendaten)
+            If Not neuesObjekt Is Nothing Then
+                MyBase.CopyTo(CObj(p_obj), onlyBaseClass)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' True when the eight listed fields match and Kontakt.Equals holds. VB string "=" treats
+        ''' Nothing and "" as equal, so an unset field matches one read back from XML.
+        ''' </summary>
+        Public Overloads Function Equals(ByVal you As Kundendaten) As Boolean
+            If (Me.UStID = you.UStID And Me.HRB = you.HRB And Me.Bankverbindung1 = you.Bankverbindung1 And Me.Bankverbindung2 = you.Bankverbindung2 And Me.Bankverbindung3 = you.Bankverbindung3 And Me.Bankverbindung4 = you.Bankverbindung4 And Me.Internet = you.Internet And Me.Kundennummer = you.Kundennummer And Kontakt.Equals(Me, you)) Then
+                Return True
+            Else
+                Return False
+            End If
+        End Function
+
+        ''' <summary>
+        ''' Both Nothing gives True, exactly one Nothing gives False. Otherwise the same field rule
+        ''' as the instance Equals applies.
+        ''' </summary>
+        Public Overloads Shared Function Equals(ByVal objA As Kundendaten, ByVal objB As Kundendaten) As Boolean
+            ' Eigentlich müsste der Equals-Operator überladen werden, um festzustellen, ob
+            ' eine Instanz "Nothing" ist, aber so kann man abfragen, ob objA = Nothing.
+
+            ' If objA and objB are Nothing Then True.
+            If objA Is Nothing AndAlso objB Is Nothing Then
+                Return True
+            End If
+            ' If objA Is Nothing Then False.
+            If objA Is Nothing Then
+                Return False
+            End If
+            ' If objB is Nothing then objA <> objB = False
+            If objB Is Nothing Then
+                Return False
+            End If
+            If (objA.UStID = objB.UStID And objA.HRB = objB.HRB And objA.Bankverbindung1 = objB.Bankverbindung1 And objA.Bankverbindung2 = objB.Bankverbindung2 And objA.Bankverbindung3 = objB.Bankverbindung3 And objA.Bankverbindung4 = objB.Bankverbindung4 And objA.Internet = objB.Internet And objA.Kundennummer = objB.Kundennummer And Kontakt.Equals(objA, objB)) Then
+                Return True
+            Else
+                Return False
+            End If
+
+        End Function
+
+
+#End Region
+
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Galnelio.PVscout
+Partial Public Class PrintRangeDCPlan
+    Inherits PrintRange
+
+End Class
+End Namespace

@@ -1,0 +1,7 @@
+Partial Module GestellsystemFunktionen
+
+    Partial Friend Class ai
+
+    End Class
+
+End Module

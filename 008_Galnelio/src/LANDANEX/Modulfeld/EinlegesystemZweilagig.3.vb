@@ -1,0 +1,197 @@
+Option Strict Off
+Option Explicit On
+
+Imports Galnelio.Dachzeichnung.Controls
+Imports Galnelio.Dachzeichnung
+
+Namespace LANDANEX.Modulfeld
+Partial Public Class EinlegesystemZweilagig
+    Inherits PVscout.Gestellsystem.StatischesModulfeld
+
+    ''' <summary>
+    ''' Adds one fixed fastening point for every base rail and matching roof member pair.
+    ''' </summary>
+    Private Sub setzeBefestigungsmittelNachDK()
+        For Each grundschiene In GrundSchienen
+            Dim BefestigungsMittel As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)
+
+            ' Only roof members whose segment flag matches the field's flag get fastening points.
+            If Not getSegment Then
+                BefestigungsMittel = CType(mDach, RoofElemente).GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = False)
+            Else
+                BefestigungsMittel = CType(mDach, RoofElemente).GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = True)
+            End If
+
+            For Each konstruktion In BefestigungsMittel
+
+                Dim Befestigungshoehe As PointF = Nothing
+                Dim BefestigungsPunkt As RafterPoint
+                If Not getSegment Then
+                    'Grundschienenmitte
+                    Befestigungshoehe = New PointF(CSng(grundschiene.Pos.X + grundschiene.Size.Width * 0.5), CSng(CDbl(konstruktion.getMaxY(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                Else
+                    ' The point sits half an overhang to the right of the member's MaxX, at half
+                    ' an overhang below the rail's top.
+                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.getMaxX) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.Pos.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                End If
+
+                BefestigungsPunkt = New RafterPoint(Befestigungshoehe, mDach.Pos.Y, mDach, -1, 10)
+                BefestigungsPunkt.Fixiert = True
+                BefestigungsPunkte.Add(BefestigungsPunkt)
+
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Checks overhang over all base and inlay rails against the substructure limits.
+    ''' </summary>
+    Private Sub kragArmPruefen()
+        Dim ausgabeDetails As Boolean
+        Dim liste = New List(Of Rail)
+        Dim PVModulListe As List(Of PVModul)
+        liste.AddRange(GrundSchienen)
+        liste.AddRange(EinlegeSchienen)
+        ausgabeDetails = True
+        ' Details are turned off only on a purlin roof, when the check is off or the purlin is not
+        ' reinforced. Every other roof type keeps them on.
+        If mDatenZeichnung.KragarmPruefungAktiv AndAlso mDatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not mDatenZeichnung.Pfette.IstVerstaerkt Then
+            ausgabeDetails = False
+        ElseIf mDatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not mDatenZeichnung.KragarmPruefungAktiv Then
+            ausgabeDetails = False
+        End If
+        PVModulListe = PvModule
+        ' Both limits are divided by 1000 before the check, so a value of 500 is passed as 0.5.
+        ' The module list goes through a local and is then assigned back to PvModule.
+        RoofElemente.UeberschrittenenKragarmPruefen(mUnterbau.Kraegerauskragung / 1000, mUnterbau.getTraegerUeberstand / 1000, PVModulListe, liste, BefestigungsPunkte, CType(mDach, RoofElemente), ausgabeDetails)
+        PvModule = PVModulListe
+    End Sub
+
+    ''' <summary>
+    ''' Finds new roof members for overhanging modules, then lengthens or frees their rails.
+    ''' </summary>
+    Private Sub UeberkragungKoriegieren()
+        ' Neue Dachkonstruktionen aufgrund Mindestabstand finden
+        Dim sortedListFehlerhafteModule = New SortedList(Of Double, List(Of PVModul))
+
+        ' Faulty modules are grouped by their left edge (horizontal) or top edge (vertical), so
+        ' each row or column is corrected once, in ascending position. Keys must match exactly to
+        ' share a group.
+        For Each fehlerModul In FehlerhafteModule
+
+            If getHorizontal Then
+                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.getMinX, Double)) Then
+                    sortedListFehlerhafteModule.Add(CType(fehlerModul.getMinX, Double), New List(Of PVModul))
+                End If
+                sortedListFehlerhafteModule(CType(fehlerModul.getMinX, Double)).Add(fehlerModul)
+            Else
+                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.getMinY, Double)) Then
+                    sortedListFehlerhafteModule.Add(CType(fehlerModul.getMinY, Double), New List(Of PVModul))
+                End If
+                sortedListFehlerhafteModule(CType(fehlerModul.getMinY, Double)).Add(fehlerModul)
+            End If
+
+        Next
+
+        For Each kp In sortedListFehlerhafteModule.Values
+
+            If getHorizontal AndAlso getSegment Then
+                Dim neueSeg1Kon As Dachkonstruktion
+                Dim neueSeg2Kon As Dachkonstruktion
+                ' Each group has at least one module, so kp(0) always exists. Its edge flags stand
+                ' for the whole group.
+                If Not kp(0).isLeftmodul Then
+                    ' Dachkonstruktion an der linken Seite finden
+                    neueSeg1Kon = getDachkonstruktionAm(kp(0).getMinX, True, getSegment, DachKonstruktionen(0).Typ)
+                    If neueSeg1Kon IsNot Nothing Then
+
+                        setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
+
+                        ' Schienen verlängern
+                        For Each mod1 As PVModul In kp
+                            For Each schiene As Rail In getModultraegerUnterModul(mod1)
+                                Dim Abstand As Single
+                                ' Math.Abs means the rail is always lengthened, whichever side of
+                                ' the module edge the member lies on.
+                                Abstand = Math.Abs(mod1.getMinX - CSng(neueSeg1Kon.getMaxX))
+                                ' Moving the rail left by Abstand and widening it by the same
+                                ' amount keeps its right end where it was.
+                                schiene.Pos = New PointF(schiene.Pos.X - Abstand, schiene.Pos.Y)
+                                schiene.Size = New SizeF(schiene.Size.Width + Abstand, schiene.Size.Height)
+                            Next
+                        Next
+                    End If
+                End If
+                If Not kp(0).isRightModul Then
+                    ' Dachkonstruktion an der rechten Seite finden
+                    neueSeg2Kon = getDachkonstruktionAm(kp(0).getMaxX - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
+                    If neueSeg2Kon IsNot Nothing Then
+
+                        setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
+
+                        ' Schienen verlängern
+                        For Each mod2 As PVModul In kp
+                            For Each schiene As Rail In getModultraegerUnterModul(mod2)
+                                Dim Abstand As Single = Math.Abs(mod2.getMaxX - CSng(neueSeg2Kon.getMinX))
+                                ' Extending to the right only needs a wider rail, so Pos stays.
+                                schiene.Size = New SizeF(schiene.Size.Width + Abstand, schiene.Size.Height)
+                            Next
+                        Next
+
+                    End If
+                End If
+            ElseIf getHorizontal AndAlso Not getSegment Then
+                ' Without segments the horizontal field does not lengthen rails. The base rails at
+                ' the module edge are freed instead.
+                If Not kp(0).isLeftmodul Then
+                    setzeGrundTraegerSchienenFrei(kp(0).getMinX, kp)
+                End If
+                If Not kp(0).isRightModul Then
+                    setzeGrundTraegerSchienenFrei(kp(0).getMaxX - CSng(mUnterbau.Mindestabstand / 100), kp)
+                End If
+            ElseIf Not getHorizontal AndAlso Not getSegment Then
+                If Not kp(0).isTopModul Then
+                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).getMinY, True, getSegment, DachKonstruktionen(0).Typ)
+                    'Schienen verlängern
+                    If neueSeg1Kon IsNot Nothing Then
+                        setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
+
+                        For Each mod1 As PVModul In kp
+                            For Each schiene As Rail In getModultraegerUnterModul(mod1)
+                                Dim Abstand As Single
+                                Abstand = Math.Abs(mod1.getMinY - CSng(neueSeg1Kon.getMaxY(True)))
+                                schiene.Pos = New PointF(schiene.Pos.X, schiene.Pos.Y - Abstand)
+                                schiene.Size = New SizeF(schiene.Size.Width, schiene.Size.Height + Abstand)
+                            Next
+                        Next
+                    End If
+                End If
+                If Not kp(0).isBottomModul Then
+                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).getMaxY - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
+                    If neueSeg2Kon IsNot Nothing Then
+                        setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
+
+                        For Each mod2 As PVModul In kp
+                            For Each schiene As Rail In getModultraegerUnterModul(mod2)
+                                Dim Abstand As Single
+                                Abstand = Math.Abs(mod2.getMaxY - CSng(neueSeg2Kon.getMinY(True)))
+                                schiene.Size = New SizeF(schiene.Size.Width, schiene.Size.Height + Abstand)
+                            Next
+                        Next
+                    End If
+                End If
+            ElseIf Not getHorizontal AndAlso getSegment Then
+                If Not kp(0).isTopModul Then
+                    setzeGrundTraegerSchienenFrei(kp(0).getMinY, kp)
+                End If
+                If Not kp(0).isBottomModul Then
+                    setzeGrundTraegerSchienenFrei(kp(0).getMaxY - CSng(mUnterbau.Mindestabstand / 100), kp)
+                End If
+
+            End If
+
+        Next
+    End Sub
+
+End Class
+End Namespace

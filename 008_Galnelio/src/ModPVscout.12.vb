@@ -1,0 +1,288 @@
+Imports Galnelio
+
+Partial Public Module ModPVscout
+
+    Friend g_SerializerDatenbanken As Galnelio.Serialisation
+
+    ''' <summary>
+    ''' liest die Projektdaten vom Gui ein und überschreibt die Projektdaten im Projekt.
+    ''' </summary>
+    Public Sub g_dlgMain_UserProjekt_holeWerteVonGui(ByVal projektDaten As Kontakt.Projektdaten)
+        Try
+            ' This gives the comparison below a stored object to compare against.
+            If g_projekt.ProjektDaten Is Nothing Then g_projekt.ProjektDaten = New Kontakt.Projektdaten
+
+            ' The stored data are replaced only when the <> operator finds them different from the
+            ' GUI data.
+            If (g_projekt.ProjektDaten <> projektDaten) Then
+                g_projekt.ProjektDaten = deepCopy(projektDaten)
+            End If
+
+        Catch ex As Exception
+            handleException(New PVError(PVError.SCH_ERROR_WEBAPI_NOT_FOUND, ex))
+        End Try
+
+
+    End Sub
+
+    Private Sub g_dlgMain_UserProjekt_SchreibeWerteAufGui(ByVal sender As Object, ByVal func As userProjekt.getProjektdaten)
+        ' The GUI always receives an object. When the project has none, it gets an empty
+        ' Projektdaten.
+        If g_projekt.ProjektDaten IsNot Nothing Then
+            func(g_projekt.ProjektDaten)
+        Else
+            func(New Kontakt.Projektdaten)
+        End If
+    End Sub
+
+
+
+
+    ''' <summary>
+    ''' Projektdaten in die Kundendaten des Projekts übertragen
+    ''' </summary>
+    Private Sub g_dlgMain_UserProjektdaten_ProjektDatenZuKundenDaten(ByVal p_sender As Object, ByVal p_Projektdaten As Kontakt.IKontaktPerson)
+
+        ' Without data the customer record stays unchanged.
+        If p_Projektdaten Is Nothing Then Exit Sub
+
+        If g_projekt.KundenDaten Is Nothing Then
+            g_projekt.KundenDaten = New Kontakt.Kundendaten
+        End If
+        g_projekt.KundenDaten.uebernehmeKontaktPerson(p_Projektdaten)
+
+        ' The argument must be a Kontakt.Projektdaten, otherwise DirectCast throws, even though
+        ' the parameter accepts any IKontaktPerson.
+        If DirectCast(p_Projektdaten, Kontakt.Projektdaten) IsNot Nothing Then
+            ' A Nothing street leaves the customer's existing street in place.
+            If DirectCast(p_Projektdaten, Kontakt.Projektdaten).Strasse IsNot Nothing Then
+                g_projekt.KundenDaten.Strasse = DirectCast(p_Projektdaten, Kontakt.Projektdaten).Strasse
+            End If
+        End If
+
+    End Sub
+
+
+#Region "OnlineExport"
+
+    Private Function starteERPExport(ByVal sender As Object, ByVal e As Object, ByRef p_ResetValue As Boolean) As Boolean
+        ' With online export switched off, the result is True and nothing is exported.
+        If Not g_MainDialog.m_frmMain.isChecked_btnOnlineExport Then
+            Return True
+        End If
+
+        ' The project path names a file, so only its parent directory is created.
+        Call starteERPExport(g_projekt.getPath, p_ResetValue, True)
+        Return p_ResetValue
+    End Function
+
+    Private Sub starteERPExport(ByVal p_Folder As Object, ByRef r_ResetValue As Boolean, ByVal p_isFile As Boolean)
+        Dim ertrag As Double
+        Dim nennleistung As Double
+
+        If p_Folder Is Nothing Then
+            g_MainDialog.SetInfoMessage(Lang(299940))
+            Return
+        End If
+
+        '' Zielverzeichnis anlegen
+        If Not System.IO.Directory.Exists(p_Folder) AndAlso Not p_isFile Then
+            System.IO.Directory.CreateDirectory(p_Folder)
+        ElseIf Not System.IO.Directory.Exists(p_Folder) AndAlso p_isFile Then
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(p_Folder))
+        End If
+
+        ' Without a bill of materials, an QuavitecSharp export is not started. Any answer other than
+        ' No leaves r_ResetValue untouched, and only No sets it to True.
+        If (g_projekt.Stueckliste Is Nothing) AndAlso hasERPQuavitecSharp(getERPSystem()) Then
+            If g_MainDialog.MessageBox(Lang(299976), "", MessageBoxButtons.YesNo) <> DialogResult.No Then
+                Exit Sub
+            End If
+
+            r_ResetValue = True
+            Return
+        End If
+
+        ' Both values stay 0 when the project has no combinations. Otherwise only the first
+        ' combination is used.
+        ertrag = 0D
+        nennleistung = 0D
+
+        If (g_projekt.DataListKomponenten IsNot Nothing) AndAlso (CType(g_projekt.DataListKomponenten, Auslegung.Kombination.DataList).getKombinationen() IsNot Nothing) AndAlso (CType(g_projekt.DataListKomponenten, Auslegung.Kombination.DataList).getKombinationen.Count > 0) Then
+            ' Ertrag und Nennleistung der ersten Kombination ermitteln
+            ertrag = getSpezErtrag(CType(g_projekt.DataListKomponenten, Auslegung.Kombination.DataList).getKombinationen()(0), False)
+            nennleistung = getNennleistungKWp(CType(g_projekt.DataListKomponenten, Auslegung.Kombination.DataList).getKombinationen()(0), False)
+
+        End If
+
+        ' The branches are exclusive and QuavitecSharp takes precedence. If no ERP system matches,
+        ' nothing is written.
+        If hasERPQuavitecSharp(getERPSystem()) Then
+            Call doOrderDataExportQuavitecSharp(g_projekt.getPath, True, ertrag, nennleistung)
+
+        ElseIf hasERPAufmass(getERPSystem()) Then
+            Call doAufmassExport(g_projekt.getPath, True, ertrag, nennleistung)
+
+        ElseIf hasERPProduktdatenbank(getERPSystem()) Then
+            Call doProduktDatenExport(g_projekt.getPath, True, ertrag, nennleistung)
+
+        End If
+    End Sub
+
+    Public Function readOrderDataQuavitecSharp(ByVal p_filenameWithoutExtension As String) As Galnelio.ERP.OrderData
+        Dim tmp_OrderData As Galnelio.ERP.OrderData
+
+        ' An empty or missing name returns Nothing and nothing is read.
+        If isNullOrEmpty(p_filenameWithoutExtension) Then Return Nothing
+
+        ' The extension is removed here because the deserializer adds it again. Replace removes
+        ' every occurrence in the name, not only a trailing one.
+        p_filenameWithoutExtension = p_filenameWithoutExtension.Replace(enumDatabases.auftragsdaten.getFileNameExtension, "")
+
+        tmp_OrderData = New Galnelio.ERP.OrderData()
+
+        Call g_SerializerDatenbanken.startDeSerialize(Of Galnelio.ERP.OrderData)(p_filenameWithoutExtension, tmp_OrderData, Nothing, enumDatabases.auftragsdaten.getFileNameExtension)
+
+        Return tmp_OrderData
+    End Function
+
+    Private Sub doOrderDataExportQuavitecSharp(ByVal p_Folder As Object, ByVal p_isFile As Boolean, ByVal p_ertrag As Double, ByVal p_nennleistung As Double)
+        Dim tmp_OrderData = New Galnelio.ERP.OrderData(g_projekt.KundenDaten,
+                                                     g_projekt.ProjektDaten,
+                                                     g_projekt.getArtikelPrototypen,
+                                                     g_projekt.getBillOfMaterials,
+                                                     ERP.ERPAdditionals.Additionals,
+                                                     p_nennleistung,
+                                                     p_ertrag)
+
+        g_SerializerDatenbanken.startSerialize(Of Galnelio.ERP.OrderData)(p_Folder, tmp_OrderData)
+    End Sub
+
+    Public Sub setOrderDataQuavitecSharp(ByVal p_OrderData As Galnelio.ERP.OrderData)
+        Dim tmp_Commission As String
+        Dim tmp_Projektnummer As Integer
+        Dim tmp_Referee As String
+
+        '' daten übertragen
+        If g_projekt.KundenDaten Is Nothing Then
+            g_projekt.KundenDaten = New Kontakt.Kundendaten
+        End If
+
+        ' This writes into g_projekt.KundenDaten directly, which is why the object must exist
+        ' first.
+        Call setKundendatenVonOrderData(p_OrderData.Kundendaten)
+
+        '' daten übertragen
+        If g_projekt.ProjektDaten Is Nothing Then
+            g_projekt.ProjektDaten = New Kontakt.Projektdaten
+        End If
+
+        ' The project number is kept from the current project and is not taken from the order
+        ' data.
+        tmp_Projektnummer = CInt(g_projekt.ProjektDaten.ProjektNummer)
+        tmp_Commission = p_OrderData.Commission
+        tmp_Referee = p_OrderData.Referee
+
+        Call setProjektdatenVonOrderData(p_OrderData.Projektdaten,
+                                         p_OrderData.DeliveryDate,
+                                         tmp_Projektnummer,
+                                         tmp_Commission,
+                                         tmp_Referee)
+
+        ' The global additionals are replaced by those of the order.
+        ERP.ERPAdditionals.Additionals = p_OrderData.Additionals
+
+    End Sub
+
+    ''' <summary>
+    ''' The parameter is Object, so the members are resolved at run time. A source without one of
+    ''' these members throws MissingMemberException. Telefon1 goes to the landline field and
+    ''' Telefon2 to the mobile field.
+    ''' </summary>
+    Private Sub setKundendatenVonOrderData(ByVal kundendaten As Object)
+        g_projekt.KundenDaten.Vorname = Kundendaten.Vorname()
+        g_projekt.KundenDaten.Nachname = Kundendaten.Nachname
+        g_projekt.KundenDaten.TelefonFestnetz = Kundendaten.Telefon1
+        g_projekt.KundenDaten.TelefonMobil = Kundendaten.Telefon2
+        g_projekt.KundenDaten.EMail1 = Kundendaten.EMail1
+        g_projekt.KundenDaten.Strasse = Kundendaten.Strasse
+        g_projekt.KundenDaten.Hausnummer = Kundendaten.Hausnummer
+        g_projekt.KundenDaten.Postleitzahl = Kundendaten.Postleitzahl
+        g_projekt.KundenDaten.Ort = Kundendaten.Ort
+        g_projekt.KundenDaten.Land = Kundendaten.Land
+    End Sub
+
+    Private Sub setProjektdatenVonOrderData(ByVal projektdaten As Object, ByVal p_DeliveryDate As Object, ByVal tmp_Projektnummer As Integer, ByVal p_Commission As Object, ByVal p_Referee As Object)
+        g_projekt.ProjektDaten.ProjektNummer = tmp_Projektnummer
+
+        g_projekt.ProjektDaten.Nachname = projektdaten.Nachname
+        g_projekt.ProjektDaten.Vorname = projektdaten.Vorname
+        g_projekt.ProjektDaten.TelefonFestnetz = projektdaten.Telefon1
+        g_projekt.ProjektDaten.TelefonMobil = projektdaten.Telefon2
+        g_projekt.ProjektDaten.EMail1 = projektdaten.EMail1
+        g_projekt.ProjektDaten.Strasse = projektdaten.Strasse
+        g_projekt.ProjektDaten.Hausnummer = projektdaten.Hausnummer
+        g_projekt.ProjektDaten.Postleitzahl = projektdaten.Postleitzahl
+        g_projekt.ProjektDaten.Ort = projektdaten.Ort
+        g_projekt.ProjektDaten.Land = projektdaten.Land
+
+        ' Ansprechpartner must exist before Referee can be assigned to it.
+        If g_projekt.ProjektDaten.Ansprechpartner Is Nothing Then
+            g_projekt.ProjektDaten.Ansprechpartner = New Kontakt.Ansprechpartner()
+        End If
+
+        g_projekt.ProjektDaten.Ansprechpartner.Referee = p_Referee
+
+        g_projekt.ProjektDaten.Kommission = p_Commission
+
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' This always returns False.
+    ''' </summary>
+    Private Function starteIxdaLioxport(ByVal sender As Object, ByVal e As Object) As Boolean
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' exportiert alle Artikel aus der Velterex Datenbank in eine CSV
+    ''' </summary>
+    Public Sub exportVelterexArtikelInCSV()
+        Dim dlg As New SaveFileDialog
+        Dim outputFile As System.IO.StreamWriter
+
+        Dim artikelList As List(Of Artikel.Artikel)
+
+        dlg.Filter = "CSV Dateien|*.csv"
+        dlg.Title = Lang(300046)
+        dlg.FileName = 0
+        dlg.FilterIndex = 0
+        dlg.RestoreDirectory = True
+
+        ' Cancelling the dialog writes no file.
+        If dlg.ShowDialog() <> DialogResult.OK Then Return
+
+        artikelList = ModDatenbankVelterex.getDatabaseVelterex(True)
+
+        ' An existing file at this path is overwritten.
+        outputFile = New System.IO.StreamWriter(dlg.FileName())
+
+        outputFile.WriteLine("Artikelnummer;Bezeichnung;EK-Preis")
+
+        For Each artikelItem As Artikel.Artikel In artikelList
+            ' Articles without a number are skipped. In VB a Nothing string also equals
+            ' String.Empty here.
+            If (artikelItem.getArtikelnummer() <> String.Empty) Then
+
+                outputFile.WriteLine(artikelItem.getArtikelnummer & ";" & artikelItem.m_Bezeichnung & ";" & artikelItem.m_EK_Preis)
+
+            End If
+        Next
+        outputFile.Close()
+        outputFile.Dispose()
+
+    End Sub
+
+End Module

@@ -1,0 +1,347 @@
+Imports PVscout.Dachzeichnung
+
+Partial Public Module ModPVscout
+    ''' <summary>
+    ''' Handles a change of mounting system. The outcome is one of two: either the module layout is
+    ''' cleared and rebuilt (blNeuBelegung), or the layout is kept and only recalculated
+    ''' (blGeaendert). After that, the new system is stored and the menu and status messages are
+    ''' updated.
+    ''' </summary>
+    Private Sub g_dlgMain_GestellsystemChanged(ByVal p_sender As Object)
+        Dim neusystem As BaseGestellsystem
+        Dim altsystem As BaseGestellsystem
+        Dim dachzeichnung As DatenDachzeichnung
+        Dim blGeaendert As Boolean
+        Dim blNeuBelegung As Boolean
+        Dim userZeichnung As GUI.PVGenerator.UserDachZeichnung
+        Dim singleFixAlt As PVscout.Gestellsystem.Calnovia.SingleFix
+        Dim singleFixNeu As PVscout.Gestellsystem.Calnovia.SingleFix
+        Dim meldungLaengs As Galnelio.Controls.StatusMonitor.Objekt
+        Dim meldungQuer As Galnelio.Controls.StatusMonitor.Objekt
+        Dim meldungGarleren As Galnelio.Controls.StatusMonitor.Objekt
+
+        ' userZeichnung stays Nothing when the active view is not a roof drawing. The calls below
+        ' still receive it.
+        userZeichnung = Nothing
+        If TypeOf GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) Is GUI.PVGenerator.UserDachZeichnung Then
+            userZeichnung = CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung)
+        End If
+
+        If TypeOf GetDaten(GetZeichnung(userZeichnung)) Is DatenDachzeichnung Then
+            dachzeichnung = CType(GetDaten(GetZeichnung(userZeichnung)), DatenDachzeichnung)
+        Else
+            ' When the drawing holds no roof data, a new DatenDachzeichnung is used. The old
+            ' system is then read from that new object.
+            dachzeichnung = New DatenDachzeichnung()
+        End If
+
+        ' Work goes on with the result of Klone, not with p_sender itself. That result is what
+        ' gets stored in the drawing and the global data.
+        neusystem = CType(Klone(p_sender, True), BaseGestellsystem)
+        altsystem = CType(GetBaseGestellsystem(dachzeichnung), BaseGestellsystem)
+
+        ' False by default. Each same-family branch below sets it only on a difference that makes
+        ' the current layout unusable.
+        blNeuBelegung = False
+        If TypeOf neusystem Is PVscout.BaseGestellsystem.MelvaTo_OneFitsAll AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.MelvaTo_OneFitsAll Then
+            ' Nothing is tested first because OrElse short-circuits, so the name calls below never
+            ' receive Nothing. A missing system on either side counts as a change.
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Calnovia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Calnovia Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            ' If the set of orientations possible for the current module changes, the existing
+            ' layout may use an orientation the new system does not allow.
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            ' The trapezoidal sheet type only matters on a trapezoidal sheet roof. For other
+            ' coverings a different type does not force a new layout.
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypCalnovia(CType(neusystem, PVscout.BaseGestellsystem.Calnovia)) <> GetTrapezTypCalnovia(CType(altsystem, PVscout.BaseGestellsystem.Calnovia)) Then
+                blNeuBelegung = True
+            End If
+            ' The flat roof type is compared only for flat roofs.
+            If IstDachart(GetDachart(GetGlobaleDachdaten()), Galnelio.Typ.Dachart.FLACHDACH) AndAlso
+                GetFlachdachTyp(altsystem) <> GetFlachdachTyp(neusystem) Then
+                blNeuBelegung = True
+            End If
+            If TypeOf GetGestellsystem(altsystem) Is PVscout.Gestellsystem.Calnovia.SingleFix AndAlso TypeOf GetGestellsystem(neusystem) Is PVscout.Gestellsystem.Calnovia.SingleFix Then
+                singleFixAlt = CType(GetGestellsystem(altsystem), PVscout.Gestellsystem.Calnovia.SingleFix)
+                singleFixNeu = CType(GetGestellsystem(neusystem), PVscout.Gestellsystem.Calnovia.SingleFix)
+                ' The tilt is compared only when at least one SingleFix has a value. If both are
+                ' empty, this counts as no change.
+                If HatWert(GetNeigungswinkel(singleFixNeu)) OrElse HatWert(GetNeigungswinkel(singleFixAlt)) Then
+                    If IstUngleich(GetNeigungswinkel(singleFixNeu), GetNeigungswinkel(singleFixAlt)) Then
+                        blNeuBelegung = True
+                    End If
+                End If
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Welvotia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Welvotia Then
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Velterex AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Velterex Then
+            ' Velterex is compared by type and variant, not by system and variant name.
+            If GetVelterexTyp(CType(neusystem, PVscout.BaseGestellsystem.Velterex)) <> GetVelterexTyp(CType(altsystem, PVscout.BaseGestellsystem.Velterex)) Then
+                blNeuBelegung = True
+            End If
+            If SindVerschieden(GetVelterexVariante(CType(neusystem, PVscout.BaseGestellsystem.Velterex)), GetVelterexVariante(CType(altsystem, PVscout.BaseGestellsystem.Velterex))) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.LANNELIA AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.LANNELIA Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypLANNELIA(CType(neusystem, PVscout.BaseGestellsystem.LANNELIA)) <> GetTrapezTypLANNELIA(CType(altsystem, PVscout.BaseGestellsystem.LANNELIA)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.RallaTix AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.RallaTix Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypRallaTix(CType(neusystem, PVscout.BaseGestellsystem.RallaTix)) <> GetTrapezTypRallaTix(CType(altsystem, PVscout.BaseGestellsystem.RallaTix)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Lanvotra AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Lanvotra Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypLanvotra(CType(neusystem, PVscout.BaseGestellsystem.Lanvotra)) <> GetTrapezTypLanvotra(CType(altsystem, PVscout.BaseGestellsystem.Lanvotra)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.MiveTro AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.MiveTro Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypMiveTro(CType(neusystem, PVscout.BaseGestellsystem.MiveTro)) <> GetTrapezTypMiveTro(CType(altsystem, PVscout.BaseGestellsystem.MiveTro)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.IXRATEC AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.IXRATEC Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypIXRATEC(CType(neusystem, PVscout.BaseGestellsystem.IXRATEC)) <> GetTrapezTypIXRATEC(CType(altsystem, PVscout.BaseGestellsystem.IXRATEC)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.welvinex AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.welvinex Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypWelvinex(CType(neusystem, PVscout.BaseGestellsystem.welvinex)) <> GetTrapezTypWelvinex(CType(altsystem, PVscout.BaseGestellsystem.welvinex)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.SelraRio AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.SelraRio Then
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Obrotor AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Obrotor Then
+            ' Unlike the other families, Obrotor compares names with False as the second
+            ' argument.
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), False), GetSystemName(GetGestellsystem(altsystem), False)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), False), GetVariantenName(GetGestellsystem(altsystem), False)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            ' The Obrotor type is compared only when both systems are Trapez.
+            If TypeOf GetGestellsystem(neusystem) Is PVscout.Gestellsystem.Obrotor.Trapez AndAlso TypeOf GetGestellsystem(altsystem) Is PVscout.Gestellsystem.Obrotor.Trapez AndAlso
+                GetObrotorTyp(CType(neusystem, PVscout.BaseGestellsystem.Obrotor)) <> GetObrotorTyp(CType(altsystem, PVscout.BaseGestellsystem.Obrotor)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Zenlalio AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Zenlalio Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypZenlalio(CType(neusystem, PVscout.BaseGestellsystem.Zenlalio)) <> GetTrapezTypZenlalio(CType(altsystem, PVscout.BaseGestellsystem.Zenlalio)) Then
+                blNeuBelegung = True
+            End If
+
+        ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.elmenia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.elmenia Then
+            If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                blNeuBelegung = True
+            End If
+            If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
+                IstQuerformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstQuerformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) Then
+                blNeuBelegung = True
+            End If
+            If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
+                GetTrapezTypElmenia(CType(neusystem, PVscout.BaseGestellsystem.elmenia)) <> GetTrapezTypElmenia(CType(altsystem, PVscout.BaseGestellsystem.elmenia)) Then
+                blNeuBelegung = True
+            End If
+
+        Else
+            ' A switch to another mounting family, or to a family not listed above, always forces
+            ' a new layout. Welvotia and SelraRio pairs have empty branches, so within those
+            ' families only the blGeaendert check below applies.
+            blNeuBelegung = True
+        End If
+
+        ' Module fields and the layout are deleted before the view is refreshed. The roof is then
+        ' put back into GRUNDFLAECHE mode and flagged for recalculation, so the user starts again
+        ' from the base area.
+        If blNeuBelegung Then
+            LoescheModulfelder(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            LoescheBelegung(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            AktualisiereAnsicht(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            ' The mode is only set when it differs, so no redundant mode switch is triggered.
+            If GetDachModus(GetZeichenflaeche(GetZeichnung(userZeichnung))) <> Galnelio.Dachzeichnung.enumDachModus.GRUNDFLAECHE Then
+                SetDachModus(GetZeichenflaeche(GetZeichnung(userZeichnung)), Galnelio.Dachzeichnung.enumDachModus.GRUNDFLAECHE)
+            End If
+            SetzeNeuberechnung(GetZeichenflaeche(GetZeichnung(userZeichnung)), True)
+            SchreibeProtokoll(Nothing, "")
+        End If
+        ' blGeaendert is only evaluated when no re-layout happened. The two flags are therefore
+        ' never both True, and BerechneNeu further down never runs after a cleared layout.
+        blGeaendert = False
+
+        If Not blNeuBelegung Then
+            If TypeOf neusystem Is PVscout.BaseGestellsystem.Velterex Then
+                ' The cast of altsystem to Velterex can only be reached when both systems are
+                ' Velterex. If the old system were of another family, the final Else above would
+                ' have set blNeuBelegung and this block would be skipped.
+                If Not IstGleichesVelterexSystem(CType(altsystem, PVscout.BaseGestellsystem.Velterex), CType(neusystem, PVscout.BaseGestellsystem.Velterex)) Then
+                    blGeaendert = True
+                End If
+            ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Calnovia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Calnovia Then
+                ' In this branch the name check above has passed, so both GetGestellsystem results
+                ' are non-Nothing before Equals is called.
+                If GetCalnoviaSystemCode(CType(neusystem, PVscout.BaseGestellsystem.Calnovia)) <> GetCalnoviaSystemCode(CType(altsystem, PVscout.BaseGestellsystem.Calnovia)) OrElse
+                    Not GetGestellsystem(neusystem).Equals(GetGestellsystem(altsystem)) Then
+                    blGeaendert = True
+                End If
+            ElseIf Not GetGestellsystem(neusystem).Equals(GetGestellsystem(altsystem)) Then
+                blGeaendert = True
+            End If
+
+            If blGeaendert Then
+                SetzeNeuberechnung(GetZeichenflaeche(GetZeichnung(userZeichnung)), True)
+                AktualisiereAnsicht(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            End If
+        End If
+
+        SetBaseGestellsystem(dachzeichnung, neusystem)
+        ' This reads the system back from the drawing, so it must come after SetBaseGestellsystem.
+        ' The global data gets the same neusystem object, not a separate one.
+        SetGestellsystem(dachzeichnung, GetGestellsystem(GetBaseGestellsystem(dachzeichnung)))
+        SetBaseGestellsystem(GetGlobaleDachdaten(), neusystem)
+        SetGestellsystem(GetGlobaleDachdaten(), GetGestellsystem(GetBaseGestellsystem(dachzeichnung)))
+
+        ' True only when exactly one of the old and new systems is Welvotia. Switching between
+        ' two Welvotia systems, or between two non-Welvotia systems, does not adapt the margins.
+        If (TypeOf neusystem Is PVscout.BaseGestellsystem.Welvotia OrElse TypeOf altsystem Is PVscout.BaseGestellsystem.Welvotia) AndAlso
+            Not (TypeOf neusystem Is PVscout.BaseGestellsystem.Welvotia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Welvotia) Then
+            ' This runs after the new system has been stored above, so it adapts to neusystem.
+            ' Both the drawing and the global data use the roof type of the drawing.
+            PasseGestellsystemAn(dachzeichnung, GetDachart(dachzeichnung), neusystem)
+            PasseGestellsystemAn(GetGlobaleDachdaten(), GetDachart(dachzeichnung), neusystem)
+            ' The drawing surface takes the margins scaled by 100 as Single. For example, a stored
+            ' margin of 0.25 becomes 25.0.
+            SetRandOben(GetZeichenflaeche(GetZeichnung(userZeichnung)), CSng(GetRandOben(dachzeichnung) * 100.0))
+            SetRandUnten(GetZeichenflaeche(GetZeichnung(userZeichnung)), CSng(GetRandUnten(dachzeichnung) * 100.0))
+            SetRandLinks(GetZeichenflaeche(GetZeichnung(userZeichnung)), CSng(GetRandLinks(dachzeichnung) * 100.0))
+            SetRandRechts(GetZeichenflaeche(GetZeichnung(userZeichnung)), CSng(GetRandRechts(dachzeichnung) * 100.0))
+            AktualisiereZeichnung(GetZeichnung(userZeichnung))
+        End If
+
+        ' The roof area is copied from the global data into the drawing on every change, whichever
+        ' branch ran.
+        SetDachflaeche(GetZeichnung(userZeichnung), GetDachflaeche(GetGlobaleDachdaten()))
+
+        If blGeaendert Then
+            ' Recalculate, redraw, then re-enter the current mode. The current mode is passed, so
+            ' this refreshes the mode rather than changing it.
+            BerechneNeu(GetZeichenflaeche(GetZeichnung(userZeichnung)), False, True)
+            ZeichneNeu(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            WechsleModus(userZeichnung, GetDachModus(GetZeichenflaeche(GetZeichnung(userZeichnung))), False)
+        End If
+
+        ' Without a base system, the menu receives Nothing for the system, the module and the base
+        ' system.
+        If dachzeichnung Is Nothing OrElse GetBaseGestellsystem(dachzeichnung) Is Nothing Then
+            AktualisiereMenue(CType(GetMainFrame(GetHauptdialog()), Galnelio.Controls.Navigation.UserMainFrame).menuUserDachzeichnung, Nothing, Nothing, Nothing)
+        Else
+            AktualisiereMenue(CType(GetMainFrame(GetHauptdialog()), Galnelio.Controls.Navigation.UserMainFrame).menuUserDachzeichnung, GetGestellsystem(GetBaseGestellsystem(dachzeichnung)), GetPVModul(dachzeichnung), GetBaseGestellsystem(dachzeichnung))
+        End If
+
+        ' Format warnings are skipped for the Obrotor base frame. Otherwise they are shown only
+        ' for KlemmsystemEinlagig and FixZ.
+        If Not TypeOf GetAktivesGestellsystem(GetGlobaleDachdaten()) Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+            meldungLaengs = New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.LAENGSFORMAT_NICHT_MOEGLICH, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
+            meldungQuer = New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.QUERFORMAT_NICHT_MOEGLICH, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
+            If TypeOf GetGestellsystem(GetBaseGestellsystem(dachzeichnung)) Is PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig OrElse
+                TypeOf GetGestellsystem(GetBaseGestellsystem(dachzeichnung)) Is PVscout.Gestellsystem.Calnovia.FixZ Then
+                If Not IstQuerformatMoeglich(GetAktivesGestellsystem(dachzeichnung), GetPVModul(dachzeichnung)) Then
+                    ZeigeStatusmeldung(GetHauptdialog(), meldungQuer)
+                End If
+                If Not IstLaengsformatMoeglich(GetAktivesGestellsystem(dachzeichnung), GetPVModul(dachzeichnung)) Then
+                    ZeigeStatusmeldung(GetHauptdialog(), meldungLaengs)
+                End If
+            End If
+        End If
+
+        ' For Garleren the clamp message follows the current state. It is shown when manual module
+        ' clamps are set and removed when they are not.
+        If TypeOf GetAktivesGestellsystem(dachzeichnung) Is PVscout.Gestellsystem.Welvotia.Garleren Then
+            meldungGarleren = New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WELVOTIA_GARLEREN_MANUELLE_ANZ_MODULBUEGEL, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
+            If HatManuelleModulbuegel(CType(GetAktivesGestellsystem(dachzeichnung), PVscout.Gestellsystem.Welvotia.Garleren)) Then
+                ZeigeStatusmeldung(GetHauptdialog(), meldungGarleren)
+            Else
+                EntferneStatusmeldung(GetHauptdialog(), meldungGarleren)
+            End If
+        End If
+    End Sub
+
+End Module

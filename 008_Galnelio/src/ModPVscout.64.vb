@@ -1,0 +1,75 @@
+Partial Module ModPVscout
+
+
+    ''' <summary>
+    ''' Liste von Menüitems
+    ''' </summary>
+    Private navigationsItemListe As Hashtable
+
+    ''' <summary>
+    ''' Sequenz der Schritte
+    ''' </summary>
+    Private Sub buildNavigation()
+
+        ' The table is created only once and never cleared, so a second call reaches Hashtable.Add
+        ' with keys already present and throws ArgumentException; this routine may run only once
+        ' per table.
+        If navigationsItemListe Is Nothing Then
+            navigationsItemListe = New Hashtable
+        End If
+
+        ' Arguments are caption, screen, whether it opens as a dialog, the screen of the parent
+        ' entry, and the caption of the parent menu entry. An empty parent marks a top-level step,
+        ' and the screen name given here is what child entries use to refer to it.
+        navigationsItemListe.Add(MenuePunkt.Project, New FirmenEinstellungen.NavigationsItem("", "Q07Anl", False, "", ""))
+        ' An entry with an empty screen opens nothing of its own. It only places the step under
+        ' the screen named in the fourth argument.
+        navigationsItemListe.Add(MenuePunkt.Location, New FirmenEinstellungen.NavigationsItem("", "", False, "Q07Anl", ""))
+        navigationsItemListe.Add(MenuePunkt.Verbrauch, New FirmenEinstellungen.NavigationsItem("Strombedarf", "Verbrauch", False, "Q07Anl", ""))
+        navigationsItemListe.Add(MenuePunkt.Projektdaten, New FirmenEinstellungen.NavigationsItem("Projektdaten", "Projektdaten", False, "Q07Anl", ""))
+        navigationsItemListe.Add(MenuePunkt.Kundendaten, New FirmenEinstellungen.NavigationsItem("Kundendaten", "Kundendaten", False, "Q07Anl", ""))
+        navigationsItemListe.Add(MenuePunkt.PVGenerator, New FirmenEinstellungen.NavigationsItem("Erzeugeranpassung", "PVGenerator", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.DachAuswahl, New FirmenEinstellungen.NavigationsItem("", "", False, "PVGenerator", ""))
+        ' This entry opens the same screen as its parent step, so one screen can stand for more
+        ' than one entry.
+        navigationsItemListe.Add(MenuePunkt.Generatorparameter, New FirmenEinstellungen.NavigationsItem("Spitzenleistung", "PVGenerator", False, "PVGenerator", ""))
+        navigationsItemListe.Add(MenuePunkt.Roof, New FirmenEinstellungen.NavigationsItem("Dachmaße", "FrmDach", False, "PVGenerator", ""))
+        ' The fifth argument must match the caption of the Roof entry character for character.
+        ' Renaming "Dachmaße" there without changing these dialog entries breaks the link.
+        navigationsItemListe.Add(MenuePunkt.AddDisturb, New FirmenEinstellungen.NavigationsItem("Verschattungshindernis", "UserStoerobjekt", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.ModulAuswahl, New FirmenEinstellungen.NavigationsItem("Benutzermodule", "UserAuswahlModul", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.Gestellsystem, New FirmenEinstellungen.NavigationsItem("Dachhaken", "FrmGestellsystem", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.AddModul, New FirmenEinstellungen.NavigationsItem("Benutzermodul", "UserModulfeld", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.Komplettsystem, New FirmenEinstellungen.NavigationsItem("Gesamtsystem", "FrmKomplettsystem", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.Auslegung, New FirmenEinstellungen.NavigationsItem("", "Q04Planen", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.AuslegungWRFilter, New FirmenEinstellungen.NavigationsItem("WR Anpassung", "AuslegungAlternativenWR", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.AuslegungErgebnis, New FirmenEinstellungen.NavigationsItem("Auswahl", "AuslegungAlternativenErgebnis", False, "Q04Planen", ""))
+        ' Captions may repeat, as "Modulauswahl" does in the storage steps, because entries are
+        ' looked up by the MenuePunkt key, not by caption.
+        navigationsItemListe.Add(MenuePunkt.AuslegungAlternativen, New FirmenEinstellungen.NavigationsItem("Modulauswahl", "AuslegungAlternativen", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.AuslegungStrangverschaltung, New FirmenEinstellungen.NavigationsItem("Strangverschaltung", "AuslegungStrangverschaltung", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.Verkabelung, New FirmenEinstellungen.NavigationsItem("Kabelübersicht", "Verkabelung", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.ACAnschlussplan, New FirmenEinstellungen.NavigationsItem("AC-Anschlussplan", "ACAnschlussplan", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.PVSpeicher, New FirmenEinstellungen.NavigationsItem("Solarspeicher Grunddaten", "PVSpeicherGrund", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.PVSpeicherFilter, New FirmenEinstellungen.NavigationsItem("Solarspeicher Filter", "PVSpeicherFilter", False, "PVSpeicherGrund", ""))
+        navigationsItemListe.Add(MenuePunkt.PVSpeicherErgebnis, New FirmenEinstellungen.NavigationsItem("Solarspeicher Ergebnis", "PVSpeicherErgebnisUebersicht", False, "PVSpeicherGrund", ""))
+        navigationsItemListe.Add(MenuePunkt.PVSpeicherAlternativen, New FirmenEinstellungen.NavigationsItem("Modulauswahl", "PVSpeicher", False, "PVSpeicherGrund", ""))
+        navigationsItemListe.Add(MenuePunkt.PVSpeicherPraesentation, New FirmenEinstellungen.NavigationsItem("Solarspeicher Präsentation", "PVSpeicherPraes", False, "PVSpeicherGrund", ""))
+        ' This entry opens Q04Planen just like Auslegung. Its children below name the same parent
+        ' screen, so the parent screen alone does not tell them apart from the design steps.
+        navigationsItemListe.Add(MenuePunkt.Warenkorb, New FirmenEinstellungen.NavigationsItem("", "Q04Planen", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.StuecklisteAktuell, New FirmenEinstellungen.NavigationsItem("Stückliste", "Stueckliste", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.Monitoring, New FirmenEinstellungen.NavigationsItem("Monitoring", "Monitoring", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.StuecklisteManuell, New FirmenEinstellungen.NavigationsItem("Direkteingabe", "StuecklisteEingabe", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.Preiskalkulation, New FirmenEinstellungen.NavigationsItem("Kalkulation", "Preiskalkulation", False, "Q04Planen", ""))
+        navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeit, New FirmenEinstellungen.NavigationsItem("Wirtschaftlichkeit", "Wirtschaftlichkeit", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.WirtschaftlichkeitUndFinanzierung, New FirmenEinstellungen.NavigationsItem("Szenarienvergleich", "WirtschaftlichkeitUebersicht", False, "Wirtschaftlichkeit", ""))
+        navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeitsanalyse, New FirmenEinstellungen.NavigationsItem("Infoblatt", "WirtschaftlichkeitErgebnis", False, "Wirtschaftlichkeit", ""))
+        navigationsItemListe.Add(MenuePunkt.Report, New FirmenEinstellungen.NavigationsItem("Report", "rpt_reportDruckAktuellesProjekt", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.Ausdruck, New FirmenEinstellungen.NavigationsItem("", "", False, "rpt_reportDruckAktuellesProjekt", ""))
+        navigationsItemListe.Add(MenuePunkt.Tools, New FirmenEinstellungen.NavigationsItem("Verwalten", "FirmenEinstellungen", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.Schnellauslegung, New FirmenEinstellungen.NavigationsItem("", "", False, "FirmenEinstellungen", ""))
+
+    End Sub
+
+End Module

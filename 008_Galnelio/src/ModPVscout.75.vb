@@ -1,0 +1,533 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Runtime.CompilerServices
+
+''' <summary>
+''' Each helper subscribes one handler to one event of a FrmMain instance. Both parameters are typed
+''' Object, so a wrong argument still compiles and only fails when the helper runs, even though
+''' Option Strict is off. Subscribing adds to the list: calling a helper twice with the same handler
+''' makes it run twice per raise. This module has no removal counterpart, so the form keeps every
+''' attached handler, and the object behind it, reachable for as long as the form itself is
+''' reachable.
+''' </summary>
+Module ModPVscout
+
+    ''' <summary>
+    ''' NoInlining keeps each helper as its own method at run time. The JIT never folds its body
+    ''' into the caller, so a cast or null failure shows up in a stack trace under the helper named
+    ''' after the event. All helpers here carry the attribute, and a new helper added alongside them
+    ''' should carry it as well.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_EulaOeffnen(ByVal target As Object, ByVal handler As Object)
+        ' DirectCast converts nothing: it throws InvalidCastException unless target is a FrmMain
+        ' (or a type derived from it) and handler is exactly a FrmMain.EulaOeffnenEventHandler. A
+        ' different delegate type with the same signature is rejected too, so callers must create
+        ' the handler as that type, for example New FrmMain.EulaOeffnenEventHandler(AddressOf X).
+        ' Every helper below follows the same rule with its own delegate type.
+        AddHandler DirectCast(target, FrmMain).EulaOeffnen, DirectCast(handler, FrmMain.EulaOeffnenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_HandbuchOeffnen(ByVal target As Object, ByVal handler As Object)
+        ' If target is Nothing, DirectCast passes it through, and the AddHandler call on the null
+        ' reference then throws NullReferenceException. If handler is Nothing and FrmMain declares
+        ' the event without a custom AddHandler block, the handler list stays unchanged and no
+        ' error is raised. So a missing handler fails silently here, while a missing form does
+        ' not.
+        AddHandler DirectCast(target, FrmMain).HandbuchOeffnen, DirectCast(handler, FrmMain.HandbuchOeffnenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeBenutzerWechselrichterVorhanden(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeBenutzerWechselrichterVorhanden, DirectCast(handler, FrmMain.testeBenutzerWechselrichterVorhandenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeBenutzerPVModuleVorhanden(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeBenutzerPVModuleVorhanden, DirectCast(handler, FrmMain.testeBenutzerPVModuleVorhandenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetStuecklisteGesamtpreis(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetStuecklisteGesamtpreis, DirectCast(handler, FrmMain.GetStuecklisteGesamtpreisEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' SetPreiskalkulationWerte and GetPreiskalkulationWerte are independent events. Attaching a
+    ''' handler to one does not attach anything to the other.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SetPreiskalkulationWerte(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SetPreiskalkulationWerte, DirectCast(handler, FrmMain.SetPreiskalkulationWerteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_starteAusdruckVomMenuItemAus(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).starteAusdruckVomMenuItemAus, DirectCast(handler, FrmMain.starteAusdruckVomMenuItemAusEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetPreiskalkulationWerte(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetPreiskalkulationWerte, DirectCast(handler, FrmMain.GetPreiskalkulationWerteEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' GetPreiskalkulationsWerte, with the extra s, and GetPreiskalkulationWerte above are two
+    ''' separate events with separate delegate types. A handler attached to one is never called when
+    ''' the other is raised, and each one's cast accepts only its own delegate type.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetPreiskalkulationsWerte(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetPreiskalkulationsWerte, DirectCast(handler, FrmMain.GetPreiskalkulationsWerteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetMaterialliste(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetMaterialliste, DirectCast(handler, FrmMain.GetMateriallisteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetAnlagengroesse(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetAnlagengroesse, DirectCast(handler, FrmMain.GetAnlagengroesseEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetAnlagengroesseByStueckliste(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetAnlagengroesseByStueckliste, DirectCast(handler, FrmMain.GetAnlagengroesseByStuecklisteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetAnwenderdaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetAnwenderdaten, DirectCast(handler, FrmMain.GetAnwenderdatenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetProjektdaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetProjektdaten, DirectCast(handler, FrmMain.GetProjektdatenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetKundendaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetKundendaten, DirectCast(handler, FrmMain.GetKundendatenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GetAenderungsdatum(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GetAenderungsdatum, DirectCast(handler, FrmMain.GetAenderungsdatumEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_AbstandZwischenDenPVModulenBerechnen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).AbstandZwischenDenPVModulenBerechnen, DirectCast(handler, FrmMain.AbstandZwischenDenPVModulenBerechnenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SelectedPVDisturbObjectChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SelectedPVDisturbObjectChanged, DirectCast(handler, FrmMain.SelectedPVDisturbObjectChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventSelectedModulChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventSelectedModulChanged, DirectCast(handler, FrmMain.eventSelectedModulChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_RoofpointPositionChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).RoofpointPositionChanged, DirectCast(handler, FrmMain.RoofpointPositionChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GeneratorDachEindeckungChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GeneratorDachEindeckungChanged, DirectCast(handler, FrmMain.GeneratorDachEindeckungChangedEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' The test helpers from here on are ordinary subscriptions. They follow the same cast rules
+    ''' and have the same lack of removal as the rest.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeAkkuDiagramme(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeAkkuDiagramme, DirectCast(handler, FrmMain.testeAkkuDiagrammeEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeIpadImport(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeIpadImport, DirectCast(handler, FrmMain.testeIpadImportEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeEigeneSeiten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeEigeneSeiten, DirectCast(handler, FrmMain.testeEigeneSeitenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_GestellsystemChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).GestellsystemChanged, DirectCast(handler, FrmMain.GestellsystemChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testErweiterungenVorhanden(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testErweiterungenVorhanden, DirectCast(handler, FrmMain.testErweiterungenVorhandenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeSchatten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeSchatten, DirectCast(handler, FrmMain.testeSchattenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeACAnschlussplan(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeACAnschlussplan, DirectCast(handler, FrmMain.testeACAnschlussplanEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testStueckliste(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testStueckliste, DirectCast(handler, FrmMain.testStuecklisteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testGeneratorInfo(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testGeneratorInfo, DirectCast(handler, FrmMain.testGeneratorInfoEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_testeAuslegung(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).testeAuslegung, DirectCast(handler, FrmMain.testeAuslegungEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' The Lese and Schreibe helpers for the roof drawing, and those for the generator data further
+    ''' down, attach to four distinct events. Each direction needs its own handler of its own
+    ''' delegate type.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_LeseGeneratorDatenVonDachZeichnungGUI(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).LeseGeneratorDatenVonDachZeichnungGUI, DirectCast(handler, FrmMain.LeseGeneratorDatenVonDachZeichnungGUIEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventGeneratorDatenHolen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventGeneratorDatenHolen, DirectCast(handler, FrmMain.eventGeneratorDatenHolenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventDruckAuswahlChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventDruckAuswahlChanged, DirectCast(handler, FrmMain.eventDruckAuswahlChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeGeneratorDatenAufDachZeichnungGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeGeneratorDatenAufDachZeichnungGui, DirectCast(handler, FrmMain.SchreibeGeneratorDatenAufDachZeichnungGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventDatumsTypFuerAusdruckeChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventDatumsTypFuerAusdruckeChanged, DirectCast(handler, FrmMain.eventDatumsTypFuerAusdruckeChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStarteProjektAusdruck(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStarteProjektAusdruck, DirectCast(handler, FrmMain.eventStarteProjektAusdruckEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStarteSchnellauslegungsAusdruck(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStarteSchnellauslegungsAusdruck, DirectCast(handler, FrmMain.eventStarteSchnellauslegungsAusdruckEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' The event name after the dot must match the declaration on FrmMain letter for letter, and
+    ''' the delegate type is that name plus EventHandler. Changing the spelling here alone stops the
+    ''' module from compiling. Changing it on FrmMain alone has the same effect.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventSetMulitpageAnzahl(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventSetMulitpageAnzahl, DirectCast(handler, FrmMain.eventSetMulitpageAnzahlEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStarteAngebotstext(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStarteAngebotstext, DirectCast(handler, FrmMain.eventStarteAngebotstextEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStarteDachNotizen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStarteDachNotizen, DirectCast(handler, FrmMain.eventStarteDachNotizenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStarteEigeneSeiten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStarteEigeneSeiten, DirectCast(handler, FrmMain.eventStarteEigeneSeitenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_RoofSelectedChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).RoofSelectedChanged, DirectCast(handler, FrmMain.RoofSelectedChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_WartungsgangChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).WartungsgangChanged, DirectCast(handler, FrmMain.WartungsgangChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_LeseGeneratorDatenVonGeneratorDatenGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).LeseGeneratorDatenVonGeneratorDatenGui, DirectCast(handler, FrmMain.LeseGeneratorDatenVonGeneratorDatenGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_WRFilterAuswerten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).WRFilterAuswerten, DirectCast(handler, FrmMain.WRFilterAuswertenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeGeneratorDatenAufGeneratorDatenGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeGeneratorDatenAufGeneratorDatenGui, DirectCast(handler, FrmMain.SchreibeGeneratorDatenAufGeneratorDatenGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventCADExportStart(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventCADExportStart, DirectCast(handler, FrmMain.eventCADExportStartEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventObrotorExport(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventObrotorExport, DirectCast(handler, FrmMain.eventObrotorExportEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventSchreibeWerteVonPraesentationAufGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventSchreibeWerteVonPraesentationAufGui, DirectCast(handler, FrmMain.eventSchreibeWerteVonPraesentationAufGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_WirtschaftlichkeitsDatenHolenFuerKreditkonditionen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).WirtschaftlichkeitsDatenHolenFuerKreditkonditionen, DirectCast(handler, FrmMain.WirtschaftlichkeitsDatenHolenFuerKreditkonditionenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_WirtschaftlichkeitPVProfitProjektHolen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).WirtschaftlichkeitPVProfitProjektHolen, DirectCast(handler, FrmMain.WirtschaftlichkeitPVProfitProjektHolenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_userWirtschaftlichkeitsbetrachtungDatenHolenFuerEinstellung(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).userWirtschaftlichkeitsbetrachtungDatenHolenFuerEinstellung, DirectCast(handler, FrmMain.userWirtschaftlichkeitsbetrachtungDatenHolenFuerEinstellungEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_userWirtschaftlichkeitsbetrachtungDatenHolen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).userWirtschaftlichkeitsbetrachtungDatenHolen, DirectCast(handler, FrmMain.userWirtschaftlichkeitsbetrachtungDatenHolenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventWirtschaftlichkeitsDatenSpeichern(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventWirtschaftlichkeitsDatenSpeichern, DirectCast(handler, FrmMain.eventWirtschaftlichkeitsDatenSpeichernEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StandortSchreibeBenutzerHNNInProjekt(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StandortSchreibeBenutzerHNNInProjekt, DirectCast(handler, FrmMain.StandortSchreibeBenutzerHNNInProjektEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StandortSetzeZurueckBenutzerHNNAusProjekt(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StandortSetzeZurueckBenutzerHNNAusProjekt, DirectCast(handler, FrmMain.StandortSetzeZurueckBenutzerHNNAusProjektEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StandortHoleBenutzerHNNAusProjekt(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StandortHoleBenutzerHNNAusProjekt, DirectCast(handler, FrmMain.StandortHoleBenutzerHNNAusProjektEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventStuecklisteStuecklistenExportStart(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventStuecklisteStuecklistenExportStart, DirectCast(handler, FrmMain.eventStuecklisteStuecklistenExportStartEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_LesePVModulDatenVonGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).LesePVModulDatenVonGui, DirectCast(handler, FrmMain.LesePVModulDatenVonGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventIxdaLioxport(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventIxdaLioxport, DirectCast(handler, FrmMain.eventIxdaLioxportEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_eventERPExportStart(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).eventERPExportStart, DirectCast(handler, FrmMain.eventERPExportStartEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' ProjektDatenZuKundenDaten and KundenDatenZuProjektDaten further down are distinct events. A
+    ''' handler passed here is attached only to this direction.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_ProjektDatenZuKundenDaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).ProjektDatenZuKundenDaten, DirectCast(handler, FrmMain.ProjektDatenZuKundenDatenEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' SchreibeProjektDatenAufGui and LeseProjektDatenVonGui are separate events, as are the Kunden
+    ''' pair below. A handler for writing to the GUI cannot be passed to the reading helper, because
+    ''' the cast checks the exact delegate type.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeProjektDatenAufGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeProjektDatenAufGui, DirectCast(handler, FrmMain.SchreibeProjektDatenAufGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_LeseProjektDatenVonGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).LeseProjektDatenVonGui, DirectCast(handler, FrmMain.LeseProjektDatenVonGuiEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' The frmMain_ prefix belongs to the event's own name on FrmMain, not to the target. The
+    ''' target is cast to FrmMain exactly as in every other helper.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank, DirectCast(handler, FrmMain.frmMain_userVerkabelung_holeGueltigeKabelAusDatenbankEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_speicherKundendatenInDB(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).speicherKundendatenInDB, DirectCast(handler, FrmMain.speicherKundendatenInDBEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_holeAlleKundendaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).holeAlleKundendaten, DirectCast(handler, FrmMain.holeAlleKundendatenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_KundenDatenZuProjektDaten(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).KundenDatenZuProjektDaten, DirectCast(handler, FrmMain.KundenDatenZuProjektDatenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeKundenDatenAufGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeKundenDatenAufGui, DirectCast(handler, FrmMain.SchreibeKundenDatenAufGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_LeseKundenDatenVonGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).LeseKundenDatenVonGui, DirectCast(handler, FrmMain.LeseKundenDatenVonGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_neuesProjektAnlegen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).neuesProjektAnlegen, DirectCast(handler, FrmMain.neuesProjektAnlegenEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' As with the other frmMain_ helpers, the prefix is part of the event name, and the delegate
+    ''' type repeats it.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_frmMain_SetzeDefaultVerkabelung(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).frmMain_SetzeDefaultVerkabelung, DirectCast(handler, FrmMain.frmMain_SetzeDefaultVerkabelungEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_pruefeProjektAufAktualitaet(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).pruefeProjektAufAktualitaet, DirectCast(handler, FrmMain.pruefeProjektAufAktualitaetEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_initFirmenEinstellung(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).initFirmenEinstellung, DirectCast(handler, FrmMain.initFirmenEinstellungEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' SelectedIDChanged, like the other Changed events in this module, is attached to the FrmMain
+    ''' instance passed as target only. Handlers on another FrmMain instance are unaffected.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SelectedIDChanged(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SelectedIDChanged, DirectCast(handler, FrmMain.SelectedIDChangedEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_AnsprechpartnerHolen(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).AnsprechpartnerHolen, DirectCast(handler, FrmMain.AnsprechpartnerHolenEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerte(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerte, DirectCast(handler, FrmMain.frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_frmMain_VerkabelungVonProjektAufDieGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).frmMain_VerkabelungVonProjektAufDieGui, DirectCast(handler, FrmMain.frmMain_VerkabelungVonProjektAufDieGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SetzeStuecklisteZurueck(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SetzeStuecklisteZurueck, DirectCast(handler, FrmMain.SetzeStuecklisteZurueckEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StartStuecklistenExport(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StartStuecklistenExport, DirectCast(handler, FrmMain.StartStuecklistenExportEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' Artiekel is spelled as the event is declared on FrmMain. The same spelling carries into the
+    ''' delegate type name, so both must change together with the declaration.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_FuegeArtiekelzuDifferenzStueckliste(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).FuegeArtiekelzuDifferenzStueckliste, DirectCast(handler, FrmMain.FuegeArtiekelzuDifferenzStuecklisteEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_holeArtiekelmitArtikelgruppe(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).holeArtiekelmitArtikelgruppe, DirectCast(handler, FrmMain.holeArtiekelmitArtikelgruppeEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' Matierials has to match the event on FrmMain exactly, as it does in
+    ''' SchreibeBillOfMatierialsAufGui further down.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeManuelleBillOfMatierialsAufGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeManuelleBillOfMatierialsAufGui, DirectCast(handler, FrmMain.SchreibeManuelleBillOfMatierialsAufGuiEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StartStuecklistenAusdruckVorschau(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StartStuecklistenAusdruckVorschau, DirectCast(handler, FrmMain.StartStuecklistenAusdruckVorschauEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_StartStuecklistenAusdruck(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).StartStuecklistenAusdruck, DirectCast(handler, FrmMain.StartStuecklistenAusdruckEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_SchreibeBillOfMatierialsAufGui(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).SchreibeBillOfMatierialsAufGui, DirectCast(handler, FrmMain.SchreibeBillOfMatierialsAufGuiEventHandler)
+    End Sub
+
+    ''' <summary>
+    ''' Ergenisse is part of the declared event name on FrmMain, as it is in the Akku variant below.
+    ''' The two are separate events with separate delegate types.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_AuslegungsErgenisseVonProjektAufDieGuiFrmMain(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).AuslegungsErgenisseVonProjektAufDieGuiFrmMain, DirectCast(handler, FrmMain.AuslegungsErgenisseVonProjektAufDieGuiFrmMainEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.NoInlining)>
+    Friend Sub Add_AkkuAuslegungsErgenisseVonProjektAufDieGuiFrmMain(ByVal target As Object, ByVal handler As Object)
+        AddHandler DirectCast(target, FrmMain).AkkuAuslegungsErgenisseVonProjektAufDieGuiFrmMain, DirectCast(handler, FrmMain.AkkuAuslegungsErgenisseVonProjektAufDieGuiFrmMainEventHandler)
+    End Sub
+
+End Module

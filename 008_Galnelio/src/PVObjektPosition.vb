@@ -1,0 +1,3 @@
+Partial Class PVObjektPosition
+
+End Class

@@ -1,0 +1,466 @@
+Option Strict Off
+Option Explicit On
+
+Imports Galnelio
+Imports System.Xml
+Imports Microsoft.VisualBasic
+Imports System.Linq
+Imports System.Xml.Serialization
+
+''' <summary>
+''' Das Projekt Objekt wird verwendet um die Projektdatei oder Datenbank oder beides beinhaltet werden kann
+''' </summary>
+''' <remarks></remarks>
+Partial Public Class Projekt : Implements IXmlSerializable
+
+    ''' <summary>
+    ''' Schreibt die Projektdaten in die Projektdatei
+    ''' </summary>
+    ''' <param name="writer"></param>
+    ''' <remarks></remarks>
+    Public Sub WriteXml(writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
+
+        ' WriteXml writes only child elements. Under the IXmlSerializable contract the caller
+        ' writes the enclosing start and end element, so none is opened here.
+        Dim b As String
+        Dim g As IDictionaryEnumerator
+        Dim serializer As XmlSerializer
+        Dim ExtraZeile As String
+
+        '###########################
+        ' Dachzeichnungen sammeln
+        '###########################
+        m_hashDatenDachzeichnung = New Hashtable(Me.Daecher.Count)
+        ' The table is rebuilt from Daecher on every save. Hashtable.Add throws ArgumentException
+        ' on a duplicate ID, which would abort the save before anything is written.
+        For Each c As Galnelio.Dachzeichnung.Data.Dachzeichnung In Me.Daecher
+            m_hashDatenDachzeichnung.Add(c.ID, c)
+        Next
+
+        ' This is stored in UTC, so every save produces a different file even when the project is
+        ' unchanged.
+        writer.WriteElementString("Speicherdatum", XmlConvert.ToString(Date.Now, XmlDateTimeSerializationMode.Utc))
+
+        '###########################
+        ' Kopfdaten
+        '###########################
+        b = ""
+        If m_Projektdaten IsNot Nothing Then
+            If m_Projektdaten.Projektname IsNot Nothing Then
+                writer.WriteElementString("Projektname", m_Projektdaten.Projektname)
+            End If
+            If m_Projektdaten.Ort IsNot Nothing Then
+                b = CStr(m_Projektdaten.Ort)
+            End If
+        Else
+            ' With no project data, an empty Projektname is still written. With project data but
+            ' no name, the element is left out, so a reader must handle both cases.
+            writer.WriteElementString("Projektname", "")
+        End If
+
+        If b = "" Then
+            Dim standortListe As StandortListe = ModPVscout.g_StandortListe
+            If m_Projektdaten IsNot Nothing Then
+                ' When Ort is Nothing or empty, it is set to an empty string. Saving therefore
+                ' changes the in-memory project data, not only the file.
+                m_Projektdaten.Ort = b
+            End If
+        End If
+        ' Ort is always written, as an empty string when no place is known.
+        writer.WriteElementString("Ort", b)
+
+        ' PROJEKTKUNDEN
+        If m_Kundendaten IsNot Nothing Then
+            writer.WriteElementString("Projektkunde", m_Kundendaten.ProjektkundeAdressBlock_Format_Serialize)
+        Else
+            ' The element is written even without customer data, so Projektkunde is always
+            ' present. The full customer record follows later under Kundendaten.
+            writer.WriteElementString("Projektkunde", "")
+        End If
+
+        ' Programm
+        XML.WriteStartElement(writer, "Programm")
+        XML.WriteString(writer, "Programmname", Application.ProductName)
+        XML.WriteString(writer, "Programmversion", Application.ProductVersion)
+        XML.WriteString(writer, "Firma", Application.CompanyName)
+        ' Only the numeric OS version is stored, for example 6.1.7601.65536, not the edition name.
+        XML.WriteString(writer, "Betriebssystem", Environment.OSVersion.Version.ToString())
+        XML.WriteEndElement(writer)
+
+        ' The header block is flushed to the underlying output before a line break is inserted as
+        ' plain whitespace between it and the settings.
+        writer.Flush()
+        writer.WriteWhitespace(Environment.NewLine)
+
+        ' GLOBALE EINSTELLUNGEN 
+        If ModPVscout.g_SettingsApplication IsNot Nothing Then
+            ' Schreibe nur Einstellungen in Datei, die wirklich auch im Projekt benötigt werden.
+            ModPVscout.g_SettingsApplication.s_WriteOnlySettingsForProjectFile = True
+            XML.WriteStartElement(writer, "GlobaleEinstellungen")
+            ModPVscout.g_SettingsApplication.WriteXml(writer)
+            XML.WriteEndElement(writer)
+            ' The flag sits on the global settings object. It is reset right after writing so that
+            ' later writes of these settings are not limited to project-relevant settings.
+            ModPVscout.g_SettingsApplication.s_WriteOnlySettingsForProjectFile = False
+        End If
+
+        ' KUNDENDATEN
+        If m_Kundendaten IsNot Nothing Then
+            XML.WriteStartElement(writer, "Kundendaten")
+            m_Kundendaten.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' ANWENDERDATEN 
+        If m_Anwenderdaten IsNot Nothing Then
+            XML.WriteStartElement(writer, "Anwenderdaten")
+            m_Anwenderdaten.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' PROJEKTDATEN
+        If m_Projektdaten IsNot Nothing Then
+            XML.WriteStartElement(writer, "Projektdaten")
+            m_Projektdaten.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' DRUCKAUSWAHL
+        If m_DruckAuswahl IsNot Nothing Then
+            XML.WriteStartElement(writer, "DruckAuswahl")
+            m_DruckAuswahl.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' AC ANSCHLUSSPLAN
+        If m_ACAnschlussplan IsNot Nothing Then
+            XML.WriteStartElement(writer, "ACAnschlussplan")
+            m_ACAnschlussplan.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' DACHZEICHNUNGEN
+        If m_hashDatenDachzeichnung IsNot Nothing Then
+            ' An empty roof list writes no Dachzeichnungen element at all rather than an empty
+            ' one.
+            If m_hashDatenDachzeichnung.Count > 0 Then
+                XML.WriteStartElement(writer, "Dachzeichnungen")
+                ' Hashtable enumeration order is not the order of Daecher, so roof drawings appear
+                ' in the file in an unspecified order. The ID keys are not written by this loop.
+                g = m_hashDatenDachzeichnung.GetEnumerator()
+                While g.MoveNext()
+                    XML.WriteStartElement(writer, "Dachzeichnung")
+                    ' Each drawing writes its own content inside a Dachzeichnung element. The
+                    ' surrounding Dachzeichnungen element holds all of them.
+                    CType(g.Value, Galnelio.Dachzeichnung.Data.Dachzeichnung).WriteXml(writer)
+                    XML.WriteEndElement(writer)
+                End While
+                XML.WriteEndElement(writer)
+            End If
+        End If
+
+        ' STANDORT
+        If m_Standort IsNot Nothing Then
+            XML.WriteStartElement(writer, "Standort")
+            m_Standort.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' FILTER
+        If m_FilterWechselrichter IsNot Nothing Then
+            XML.WriteStartElement(writer, "FilterWechselrichter")
+            m_FilterWechselrichter.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If m_ObrotorArtikelOptionen IsNot Nothing Then
+            XML.WriteStartElement(writer, "ObrotorArtikelOptionen")
+            m_ObrotorArtikelOptionen.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If m_FilterPVSpeicher IsNot Nothing Then
+            XML.WriteStartElement(writer, "FilterPVSpeicher")
+            m_FilterPVSpeicher.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' GEWÄHLTE ARTIKEL
+        If m_GewaehlteWechselrichterArtikelnummern IsNot Nothing Then
+            ' Empty lists are skipped like missing ones, so a reader cannot tell an empty
+            ' selection from none.
+            If m_GewaehlteWechselrichterArtikelnummern.Count > 0 Then
+                Galnelio.Helper.XML.WriteStringArray(writer, "GewaehlteWechselrichterArtikelnummern", m_GewaehlteWechselrichterArtikelnummern.ToArray())
+            End If
+        End If
+
+        If m_GewaehltePVSpeicherArtikelnummern IsNot Nothing Then
+            If m_GewaehltePVSpeicherArtikelnummern.Count > 0 Then
+                Galnelio.Helper.XML.WriteStringArray(writer, "GewaehltePVSpeicherArtikelnummern", m_GewaehltePVSpeicherArtikelnummern.ToArray())
+            End If
+        End If
+
+        ''''''''    
+        ' KOMBINATIONEN 
+        ''''''''
+        If Not Me.m_kombination Is Nothing Then
+            XML.WriteStartElement(writer, "Kombination")
+            Me.m_kombination.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Not Me.m_kombinationListe Is Nothing Then
+            XML.WriteStartElement(writer, "KombinationListe")
+            Me.m_kombinationListe.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Not Me.m_kombinationListeMitAkku Is Nothing Then
+            XML.WriteStartElement(writer, "KombinationListeMitAkku")
+            Me.m_kombinationListeMitAkku.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' AUSLEGUNGSVERHÄLTNIS
+        XML.WriteString(writer, "AuslegungsverhaeltnisBeachten", Galnelio.XML.ConvertToString(Me.AuslegungsverhaeltnisBeachten))
+
+        XML.WriteString(writer, "Auslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.Auslegungsverhaeltnis))
+
+        XML.WriteString(writer, "AuslegungsverhaeltnisAutomatisch", Galnelio.XML.ConvertToString(Me.AuslegungsverhaeltnisAutomatisch))
+
+        ' INNERES AUSLEGUNGSVERHÄLTNIS 
+        XML.WriteString(writer, "ManuellesAuslegungsveraheltnis", Galnelio.XML.ConvertToString(Me.m_ManuellesAuslegungsveraheltnis))
+
+        ' Minimales Auslegungsverhältnis
+        XML.WriteString(writer, "MinAuslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.m_MinAuslegungsverhaeltnis))
+
+        ' Maximales Auslegungsverhältnis
+        XML.WriteString(writer, "MaxAuslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.m_MaxAuslegungsverhaeltnis))
+
+        ' EINSPEISEBEGRENZUNG
+        XML.WriteString(writer, "EinspeisebegrenzungAktiv", Galnelio.XML.ConvertToString(Me.EinspeisebegrenzungAktiv))
+
+        XML.WriteString(writer, "Einspeisebegrenzung_Prozent", Galnelio.XML.ConvertToString(Me.Einspeisebegrenzung_Prozent))
+
+        XML.WriteString(writer, "Einspeisebegrenzung_kW", Galnelio.XML.ConvertToString(Me.Einspeisebegrenzung_kW))
+
+        XML.WriteString(writer, "BegrenzungEinspeisewirkleistungBeachten", Galnelio.XML.ConvertToString(Me.m_BegrenzungEinspeisewirkleistungBeachten))
+
+        '
+        'Modultemperatur manuell
+        '
+        XML.WriteString(writer, "ManuelleModulTemperatur", Galnelio.XML.ConvertToString(Me.m_ManuelleModulTemperatur))
+
+        XML.WriteString(writer, "MinModulTemperaturUoc", Galnelio.XML.ConvertToString(Me.m_MinModulTemperaturUoc))
+
+        XML.WriteString(writer, "MinModulTemperaturUmpp", Galnelio.XML.ConvertToString(Me.m_MinModulTemperaturUmpp))
+
+        XML.WriteString(writer, "MaxModulTemperatur", Galnelio.XML.ConvertToString(Me.m_MaxModulTemperatur))
+
+        ' WETTERDATEN
+        If Me.Wetterdaten IsNot Nothing Then
+            XML.WriteStartElement(writer, "Wetterdaten")
+            Me.Wetterdaten.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Me.WetterdatenSynthese IsNot Nothing Then
+            XML.WriteStartElement(writer, "WetterdatenSynthese")
+            Me.WetterdatenSynthese.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' LASTEN
+        If Me.Lastberechnung IsNot Nothing Then
+            XML.WriteStartElement(writer, "Lastberechnung")
+            Me.Lastberechnung.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Me.Statik IsNot Nothing Then
+            XML.WriteStartElement(writer, "Statik")
+            Me.Statik.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Me.Auflastberechnung IsNot Nothing Then
+            XML.WriteStartElement(writer, "Auflastberechnung")
+            Me.Auflastberechnung.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        XML.WriteString(writer, "Windzone", Galnelio.XML.ConvertToString(Me.Windzone))
+
+        XML.WriteString(writer, "Gelaendehoehe", Galnelio.XML.ConvertToString(Me.Gelaendehoehe))
+
+        XML.WriteString(writer, "Schneelast", Galnelio.XML.ConvertToString(Me.Schneelast_kN))
+
+        XML.WriteString(writer, "Windgeschwindigkeit_Manuell", Galnelio.XML.ConvertToString(Me.m_Windgeschwindigkeit_Manuell))
+
+        '
+        'Nur Zenlalio Artikel laden und anzeigen 
+        '
+        XML.WriteString(writer, "NurZenlalioArtikelAnzeigen", Galnelio.XML.ConvertToString(Me.m_NurZenlalioArtikelAnzeigen))
+
+        '
+        'SolarManager In Warenkorb
+        '
+        XML.WriteString(writer, "SolarManager_In_Warenkorb_legen", Galnelio.XML.ConvertToString(Me.m_SolarManager_In_Warenkorb_legen))
+
+        XML.WriteString(writer, "NurStangenWareVerwenden", Galnelio.XML.ConvertToString(Me.m_NurStangenWareVerwenden))
+
+        XML.WriteString(writer, "SolarManager_Anzahl_Stecker", Galnelio.XML.ConvertToString(Me.m_SolarManager_Anzahl_Stecker))
+
+        ' Schneelast 
+        XML.WriteString(writer, "SchneelastAmBoden_Manuell", Galnelio.XML.ConvertToString(Me.m_SchneelastAmBoden_Manuell))
+
+        '
+        'Lasteingabe manuell
+        '
+        XML.WriteString(writer, "LasteingabeManuell", Galnelio.XML.ConvertToString(Me.m_LasteingabeManuell))
+
+        '
+        'Norddeutsches Tiefland
+        '
+        XML.WriteString(writer, "NorddeutschesTiefland", Galnelio.XML.ConvertToString(Me.m_NorddeutschesTiefland))
+
+        XML.WriteString(writer, "Schnellauslegung", Galnelio.XML.ConvertToString(Me.m_Schnellauslegung))
+
+        ''''''''''
+        ' WIRTSCHAFTLICHKEIT 
+        ''''''''''
+        If Not Me.m_WirtProjekt Is Nothing Then
+            XML.WriteStartElement(writer, "Wirtschaftlichkeit")
+            Me.m_WirtProjekt.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' MonitoringArtikel 
+        If Me.m_SelectedMonitoringArtikel IsNot Nothing Then
+            XML.WriteStartElement(writer, "MonitoringArtikel")
+            Me.m_SelectedMonitoringArtikel.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' Länderfreigabe
+        If Not Me.m_LaenderFreigabePraefix Is Nothing Then
+            XML.WriteStartElement(writer, "LaenderFreigabePraefix")
+            Me.m_LaenderFreigabePraefix.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' Orderdaten Dateiname 
+        XML.WriteString(writer, "OrderDataDateiMitPfad", m_OrderDataDateiMitPfad)
+
+        XML.WriteString(writer, "BenutzeUserArtikelnummer", Galnelio.XML.ConvertToString(Me.m_BenutzeUserArtikelnummer))
+
+        XML.WriteString(writer, "BenutzeUserHersteller", Galnelio.XML.ConvertToString(Me.m_BenutzeUserHersteller))
+
+        XML.WriteString(writer, "BenutzeUserBeschreibung", Galnelio.XML.ConvertToString(Me.m_BenutzeUserBeschreibung))
+
+        ''''''''''
+        ' LASTPROFIL 
+        ''''''''''
+        If Me.Lastprofil IsNot Nothing Then
+            XML.WriteStartElement(writer, "Lastprofil")
+            Me.Lastprofil.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        If Me.LastprofilSpeicher IsNot Nothing Then
+            XML.WriteStartElement(writer, "LastprofilSpeicher")
+            Me.LastprofilSpeicher.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' Lastprofil TYP gewählt 
+        XML.WriteString(writer, "LastprofilTyp_Gewaehlt", Me.m_LastprofilTyp_Gewaehlt)
+
+        ' Akku beachten 
+        XML.WriteString(writer, "Verbrauch_Akku_Beachten", Galnelio.XML.ConvertToString(Me.m_Verbrauch_Akku_Beachten))
+
+        ' Lastprofil Standard gewählt 
+        XML.WriteString(writer, "Lastprofil_StandardGewaehlt", Me.m_Lastprofil_StandardGewaehlt)
+
+        XML.WriteString(writer, "Lastprofil_Gesamtleistung_kWh", Galnelio.XML.ConvertToString(Me.m_Lastprofil_Gesamtleistung_kWh))
+
+        ' Eigenverbrauch 
+        XML.WriteString(writer, "Lastprofil_Eigenverbrauch", Galnelio.XML.ConvertToString(Me.m_Lastprofil_Eigenverbrauch))
+
+        ' Lastprofil Eigenverbrauch als Wert von 0.0 bis 1.0
+        XML.WriteString(writer, "Lastprofil_EigenverbrauchWert", Galnelio.XML.ConvertToString(m_Lastprofil_EigenverbrauchWert))
+
+        ' Lastprofil Autarkiequote als Wert von 0.0 bis 1.0
+        XML.WriteString(writer, "Lastprofil_Autarkiequote", Galnelio.XML.ConvertToString(m_Lastprofil_AutarkiequoteWert))
+
+        XML.WriteString(writer, "Lastprofil_Datenjahr", Me.m_Lastprofil_Datenjahr)
+
+        XML.WriteString(writer, "LastprofilImportedPfad", Me.m_LastprofilImportedPfad)
+
+        ' this statement tells the serializer which class it should use
+        ' to write the load profile data
+        If Me.LastprofildatenKorrespondierend IsNot Nothing Then
+            ' XmlSerializer writes its own root element, named after the type unless the type sets
+            ' a root name. There is no wrapper element here as in the other sections, so renaming
+            ' the class changes what a reader has to look for.
+            serializer = New XmlSerializer(GetType(Berechnung.Elektrik.Lastprofil.Lastprofil_Data))
+            serializer.Serialize(writer, Me.LastprofildatenKorrespondierend)
+        End If
+
+        ''''''''''
+        ' ERZEUGUNGSGANG 
+        ''''''''''
+        XML.WriteString(writer, "Erzeugunsgang_StandortID", Me.m_Erzeugunsgang_StandortID)
+
+        XML.WriteString(writer, "Erzeugungsgang_Ausrichtung_Grad", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Ausrichtung_Grad))
+
+        XML.WriteString(writer, "Erzeugungsgang_Dachneigung_Grad", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Dachneigung_Grad))
+
+        XML.WriteString(writer, "Erzeugungsgang_Nennleistung_W", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Nennleistung_W))
+
+        If Me.m_Erzeugungsgang_PVModul IsNot Nothing Then
+            XML.WriteStartElement(writer, "Erzeugungsgang_PVModul")
+            Me.m_Erzeugungsgang_PVModul.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' Schritt 4 und 5 WR im PROJEKTDATEI Speichern
+        If Me.m_SchnellauslegungWR IsNot Nothing Then
+            XML.WriteStartElement(writer, "SchnellauslegungWR")
+            Me.m_SchnellauslegungWR.WriteXml(writer)
+            XML.WriteEndElement(writer)
+        End If
+
+        ' Schritt 4 und 5 PVMs im PROJEKTDATEI Speichern
+        If Me.m_SchnellauslegungPVMArtNr IsNot Nothing Then
+            If Me.m_SchnellauslegungPVMArtNr.Count > 0 Then
+                XML.WriteStartElement(writer, "SchnellauslegungPVMArtNr")
+                ' This nests an element named SchnellauslegungPVMArtNr inside another of the same
+                ' name. The article number lists above have no such wrapper, so a reader must
+                ' expect two levels here and one level there.
+                Galnelio.Helper.XML.WriteStringArray(writer, "SchnellauslegungPVMArtNr", Me.m_SchnellauslegungPVMArtNr.ToArray())
+                XML.WriteEndElement(writer)
+            End If
+        End If
+
+        ' PREISKALKULATION
+        XML.WriteString(writer, "Preiskalkulation_Aufschlag", Me.Preiskalkulation_Aufschlag.ToString())
+
+        XML.WriteString(writer, "Preiskalkulation_Rabatt", Me.Preiskalkulation_Rabatt.ToString())
+
+        ' PREISKALKULATION ExtraZeilen
+        XML.WriteStartElement(writer, "Preiskalkulation_ExtraZeilen")
+        ' Rows are written as flat triplets with no element per row. A reader can only pair Nr,
+        ' Text and Wert by their order. Index 0 of each entry is the text and index 1 is the
+        ' value.
+        For Each ExtraZeile In Preiskalkulation_ExtraZeilen.Keys
+            XML.WriteString(writer, "ExtraZeileNr", ExtraZeile)
+            XML.WriteString(writer, "ExtraZeileText", Preiskalkulation_ExtraZeilen(ExtraZeile)(0))
+            XML.WriteString(writer, "ExtraZeileWert", Preiskalkulation_ExtraZeilen(ExtraZeile)(1))
+        Next
+        XML.WriteEndElement(writer)
+
+    End Sub
+
+
+End Class

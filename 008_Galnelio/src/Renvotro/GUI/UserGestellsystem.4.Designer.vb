@@ -1,0 +1,6 @@
+Namespace Renvotro.GUI
+Partial Class UserGestellsystem
+    Inherits Galnelio.UserControl
+
+End Class
+End Namespace

@@ -1,0 +1,53 @@
+Namespace Renvotro.GUI
+Partial Class UserGestellsystem
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+    ''' <summary>
+    ''' Branches are tested in order and the first match wins, so reordering can change which entry
+    ''' a variant selects.
+    ''' </summary>
+    Private Sub setGestellsystemTyp(gestell As PVscout.BaseGestellsystem.Renvotro, istFlachdach As Boolean)
+
+        ' The single-layer, two-layer and trapez branches apply only on non-flat roofs. On a flat
+        ' roof those variants fall through to Sued, OstWest or the first entry.
+        If gestell.IstEinlagig AndAlso Not istFlachdach AndAlso Not gestell.IstChronos Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG
+
+        ElseIf gestell.IstZweilagig AndAlso Not istFlachdach AndAlso Not gestell.IstChronos Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG
+
+        ElseIf gestell.IstZweilagig AndAlso Not istFlachdach AndAlso gestell.IstChronos Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS
+
+        ElseIf gestell.IstEinlagig AndAlso Not istFlachdach AndAlso gestell.IstChronos Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS
+
+        ElseIf gestell.IstEinlagigTrapez AndAlso Not istFlachdach Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ
+
+        ElseIf gestell.IstEinlagigTrapezChronos AndAlso Not istFlachdach Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS
+
+        ElseIf gestell.IstSued Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_SUED
+            Me.rdoAufstaenderung.Checked = True
+            Me.setNeigung(gestell.Neigung)
+            Me.rdoSued.Checked = True
+            Me.rdoSued.Focus()
+
+        ElseIf gestell.IstOstWest Then
+            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
+            Me.rdoOstWest.Checked = True
+            Me.rdoOstWest.Focus()
+
+        Else
+            ' Fallback for any variant not matched above. It needs the list to hold at least one
+            ' entry.
+            Me.cboGestellsystem.SelectedIndex = 0
+        End If
+
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,3 @@
+Partial Class StatusStrip_
+    Inherits System.ComponentModel.Component
+End Class

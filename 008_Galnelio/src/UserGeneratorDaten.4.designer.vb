@@ -1,0 +1,4 @@
+Partial Class UserGeneratorDaten
+    Inherits Galnelio.UserControl
+
+End Class

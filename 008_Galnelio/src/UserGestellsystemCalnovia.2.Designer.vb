@@ -1,0 +1,4 @@
+Partial Class UserGestellsystemCalnovia
+    Inherits Galnelio.UserControl
+
+End Class

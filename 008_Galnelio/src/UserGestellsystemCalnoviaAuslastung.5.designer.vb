@@ -1,0 +1,4 @@
+Partial Class UserGestellsystemCalnoviaAuslastung
+    Inherits Galnelio.UserControl
+
+End Class

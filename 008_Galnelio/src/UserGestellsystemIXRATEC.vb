@@ -1,0 +1,156 @@
+Imports Galnelio.Typ
+Imports PVscout.Gestellsystem
+
+Partial Public Class UserGestellsystemIXRATEC
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+#Region "Übergabe an GUI"
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+        Dim dd As PVscout.Dachzeichnung.DatenDachzeichnung = CType(AktuelleDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim gestellsystem As PVscout.BaseGestellsystem.IXRATEC = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.IXRATEC)
+
+        ' A missing or non-IXRATEC rack is replaced by a fresh default one that carries the given
+        ' sun angle. All later lookups then fall back to the first list entries.
+        If gestellsystem Is Nothing Then
+            gestellsystem = New PVscout.BaseGestellsystem.IXRATEC()
+            gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+        End If
+
+        Dim flachdach As Boolean = False
+        Dim aufgestaendert As Boolean
+        Dim i1, i2, i3 As Integer
+        With Me
+            ' Flat roofs disable the reduction group and the hook list.
+            If CType(.ParentForm, FrmGestellsystem).Dachart = Dachart.FLACHDACH Then flachdach = True
+            .ugbReduzierung.Enabled = Not flachdach
+            .cboKlemmsystemBezeichnung.Enabled = Not flachdach
+
+            aufgestaendert = False
+            .Gestellsystemarten_Einlesen(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
+
+            If gestellsystem.IstRelay Then
+                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
+            ElseIf gestellsystem.IstReduce Then
+                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ
+            ElseIf gestellsystem.IstReduceStick Then
+                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
+            ElseIf gestellsystem.IstRejectBA Then
+                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG
+                aufgestaendert = True
+            ElseIf gestellsystem.IstRelight Then
+                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST
+                aufgestaendert = True
+            Else
+                .cboGestellsystemart.SelectedIndex = 0
+            End If
+
+            ' RejectBA racks are raised, but their raising group stays hidden.
+            If gestellsystem.IstRejectBA Then
+                .ugbAufstaenderung.Visible = False
+            End If
+
+            ' Each list is refilled before the saved value is looked up, so the filling must come
+            ' first.
+            .HakenEinlesen(dd.Dacheindeckung)
+
+            If gestellsystem.Haken IsNot Nothing Then
+                If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
+                    For i1 = 0 To .cboKlemmsystemBezeichnung.Items.Count - 1
+                        ' This list holds hooks, and the type check skips entries of any other
+                        ' type before the cast.
+                        If TypeOf .cboKlemmsystemBezeichnung.Items(i1) Is IXRATEC.Artikel.Haken Then
+                            If gestellsystem.Haken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
+                                .cboKlemmsystemBezeichnung.SelectedIndex = i1
+                                Exit For
+                            End If
+                        End If
+                    Next
+                End If
+            End If
+
+            ' If nothing matched or no hook was saved, the first entry is taken. An empty list
+            ' stays at -1.
+            If .cboKlemmsystemBezeichnung.SelectedIndex = -1 Then
+                If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
+                    .cboKlemmsystemBezeichnung.SelectedIndex = 0
+                End If
+            End If
+
+            .Schienentypen_Einlesen()
+
+            If gestellsystem.Schiene IsNot Nothing Then
+                If .cboSchienentyp.Items.Count > 0 Then
+                    For i2 = 0 To .cboSchienentyp.Items.Count - 1
+                        If CType(.cboSchienentyp.Items(i2), IXRATEC.Typ.Schienentyp) = gestellsystem.Schiene Then
+                            .cboSchienentyp.SelectedIndex = i2
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+
+            If .cboSchienentyp.SelectedIndex = -1 Then
+                If .cboSchienentyp.Items.Count > 0 Then
+                    .cboSchienentyp.SelectedIndex = 0
+                End If
+            End If
+
+            ' The clamp systems offered depend on the PV module chosen in the parent form.
+            .Klemmsysteme_Einlesen(CType(.ParentForm, FrmGestellsystem).PVModul)
+
+            If gestellsystem.Klemmsystem IsNot Nothing Then
+                If .cboKlemmsystem.Items.Count > 0 Then
+                    For i3 = 0 To .cboKlemmsystem.Items.Count - 1
+                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Klemmsystem Then
+                            .cboKlemmsystem.SelectedIndex = i3
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+
+            If .cboKlemmsystem.SelectedIndex = -1 Then
+                If .cboKlemmsystem.Items.Count > 0 Then
+                    .cboKlemmsystem.SelectedIndex = 0
+                End If
+            End If
+
+            ' This goes by the entry now selected, not the saved flags, so a variant missing from
+            ' the list ends in the Else branch.
+            If CType(.cboGestellsystemart.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
+                .AufstaenderungAktiv = True
+                .ugbAufstaenderung.Visible = True
+                .Mindestabstand = 10
+            ElseIf CType(.cboGestellsystemart.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG Then
+                .AufstaenderungAktiv = True
+                .ugbAufstaenderung.Visible = False
+                .Mindestabstand = 15
+            Else
+                .AufstaenderungAktiv = False
+            End If
+
+            ' An angle outside 1 to 90 counts as unset. It then falls back to the current
+            ' drawing's rack angle, taken over only when above 1, and otherwise to
+            ' StandardNeigungswinkel.
+            If gestellsystem.Winkel < 1 Or gestellsystem.Winkel > 90 Then
+                Try
+                    If AktuelleDachzeichnung IsNot Nothing AndAlso AktuelleDachzeichnung.Gestellsystem IsNot Nothing Then
+                        If AktuelleDachzeichnung.Gestellsystem.Winkel > 1 Then
+                            CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = AktuelleDachzeichnung.Gestellsystem.Winkel
+                            ' Leaves the whole method, which is safe only while the angle stays
+                            ' the last step.
+                            Exit Sub
+                        End If
+                    End If
+                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = StandardNeigungswinkel
+                Catch ex As Exception
+                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = CDec("")
+                End Try
+            Else
+                CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = gestellsystem.Winkel
+            End If
+        End With
+    End Sub
+#End Region
+End Class

@@ -1,0 +1,201 @@
+Imports Galnelio
+Imports Galnelio.Typ
+
+Partial Public Class UserGestellsystemLanvotra
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+
+    ''' <summary>
+    ''' Shows the given rack system in the panel. A missing or non-Lanvotra system is replaced by a
+    ''' new one whose tilt is the sun incidence angle. Each list selects the matching entry, or its
+    ''' first entry when nothing matches and the list is not empty.
+    ''' </summary>
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Dacheindeckung) Implements IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+
+
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung
+        Dim g As PVscout.BaseGestellsystem.Lanvotra
+        Dim istFlachdach As Boolean
+        Dim istPlan As Boolean
+
+        daten = CType(GetElementDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        g = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.Lanvotra)
+
+        ' kein Gestellsystem übergeben -> neues anlegen
+        If g Is Nothing Then
+            g = New PVscout.BaseGestellsystem.Lanvotra()
+            g.Neigung = p_SonnenEinfallwinkelGrad
+        End If
+
+        ' Dachart checken ...
+        istFlachdach = False
+        If DirectCast(Me.ParentForm, FrmGestellsystem).Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
+            istFlachdach = True
+        End If
+
+        ' Flachdach: keine Haken
+        Me.lblHaken.Enabled = Not istFlachdach
+        Me.cmbHaken.Enabled = Not istFlachdach
+
+        istPlan = False
+
+        ' Runs before the variant and item lookups below, so those searches see the lists as
+        ' filled for this roof type and covering.
+        Me.SetVorauswahl(DirectCast(Me.ParentForm, FrmGestellsystem).Dachart, daten.Dacheindeckung)
+
+        ' Systemvariante
+        If g.IstEinlagig Then
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG
+        ElseIf g.IstZweilagig Then
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG
+        ElseIf g.IstPlan Then
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN
+            istPlan = True
+        Else
+            ' No known variant, so the first entry is shown.
+            Me.cmbGestellsystem.SelectedIndex = 0
+        End If
+
+        ' Runs after the variant is read, because the plan variant is passed in as a flag.
+        Me.SystemAnzeigeAnpassen(daten.Dacheindeckung, istPlan)
+
+        ' Haken ...
+        If g.Haken IsNot Nothing Then
+            If Me.cmbHaken.Items.Count > 0 Then
+                For i As Integer = 0 To Me.cmbHaken.Items.Count - 1
+                    If g.Haken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
+                        Me.cmbHaken.SelectedIndex = i
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+        If Me.cmbHaken.SelectedIndex = -1 Then
+            If Me.cmbHaken.Items.Count > 0 Then
+                Me.cmbHaken.SelectedIndex = 0
+            End If
+        End If
+
+        ' einlagige Schiene
+        If g.SchienentypEinlagig IsNot Nothing Then
+            If Me.cmbEinlagig.Items.Count > 0 Then
+                For i As Integer = 0 To Me.cmbEinlagig.Items.Count - 1
+                    If CType(Me.cmbEinlagig.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypEinlagig) Then
+                        Me.cmbEinlagig.SelectedIndex = i
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+        If Me.cmbEinlagig.SelectedIndex = -1 Then
+            If Me.cmbEinlagig.Items.Count > 0 Then
+                Me.cmbEinlagig.SelectedIndex = 0
+            End If
+        End If
+
+        ' zweilagige Schiene
+        If g.SchienentypZweilagig IsNot Nothing Then
+            If Me.cmbZweilagig.Items.Count > 0 Then
+                For i As Integer = 0 To Me.cmbZweilagig.Items.Count - 1
+                    If CType(Me.cmbZweilagig.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypZweilagig) Then
+                        Me.cmbZweilagig.SelectedIndex = i
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+        If Me.cmbZweilagig.SelectedIndex = -1 Then
+            If Me.cmbZweilagig.Items.Count > 0 Then
+                Me.cmbZweilagig.SelectedIndex = 0
+            End If
+        End If
+
+        ' The clamp lookup comes after this call, so it searches the clamp list as it stands once
+        ' the module is set.
+        Me.SetPVModul(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul)
+
+        ' Klemmen
+        If g.Klemmsystem IsNot Nothing Then
+            If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
+                For i As Integer = 0 To Me.cmbKlemmenEinlagig.Items.Count - 1
+                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Klemmsystem) Then
+                        Me.cmbKlemmenEinlagig.SelectedIndex = i
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+        If Me.cmbKlemmenEinlagig.SelectedIndex = -1 Then
+            If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
+                Me.cmbKlemmenEinlagig.SelectedIndex = 0
+            End If
+        End If
+
+        ' Befestigungselemente
+        Dim DachEindeckungNeu As Dacheindeckung = CType(daten.Dacheindeckung, Dacheindeckung)
+
+        ' On trapezoidal sheet the entries are compared as BefestigungselementBfmTrapez, otherwise
+        ' as Artikel. The horizontal-cut box is set only outside trapezoidal sheet.
+        If DachEindeckungNeu = Dacheindeckung.TRAPEZBLECH Then
+            If g.BefestigungselementBfmTrapez IsNot Nothing Then
+                If Me.cmbBefestigung.Items.Count > 0 Then
+                    For i As Integer = 0 To Me.cmbBefestigung.Items.Count - 1
+                        If CType(Me.cmbBefestigung.Items(i), Lanvotra.Typ.BefestigungselementBfmTrapez).Equals(g.BefestigungselementBfmTrapez) Then
+                            Me.cmbBefestigung.SelectedIndex = i
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+        Else
+            Me.CheckBoxHorizontalschnitt.Checked = g.Horizontalschnitt
+            If g.Befestigungselement IsNot Nothing Then
+                If Me.cmbBefestigung.Items.Count > 0 Then
+                    For i As Integer = 0 To Me.cmbBefestigung.Items.Count - 1
+                        If CType(Me.cmbBefestigung.Items(i), Lanvotra.Artikel.Artikel).Equals(g.Befestigungselement) Then
+                            Me.cmbBefestigung.SelectedIndex = i
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+        End If
+
+        ' The fallback to the first entry follows this call, so it applies to the list as this
+        ' call leaves it.
+        Me.BefestigungDisplayMgr()
+
+        If Me.cmbBefestigung.SelectedIndex = -1 Then
+            If Me.cmbBefestigung.Items.Count > 0 Then
+                Me.cmbBefestigung.SelectedIndex = 0
+            End If
+        End If
+
+        ' Neigung
+        If g.Neigung < 1 Or g.Neigung > 90 Then
+
+            Try
+
+                If GetElementDaten() IsNot Nothing AndAlso GetElementDaten().Gestellsystem IsNot Nothing Then
+                    If GetElementDaten().Gestellsystem.Neigung > 1 Then
+                        DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(GetElementDaten().Gestellsystem.Neigung)
+                        ' Leaving here skips nothing, since the tilt is the last step.
+                        Exit Sub
+                    End If
+                End If
+
+                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(StandardNeigung)
+
+            Catch ex As Exception
+                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec("")
+            End Try
+
+        Else
+            DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(g.Neigung)
+        End If
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,296 @@
+#Region "Imports"
+
+Imports PVscout.Dachzeichnung
+Imports Galnelio
+Imports Galnelio.Typ
+Imports MiveTro.Typ
+Imports MiveTro.Artikel
+
+#End Region 'Imports
+
+#Region "Partial Class UserGestellsystemMiveTro"
+''' <summary>
+''' <remarks>
+'''   <para>Enserieren von PVScout-Hersteller MiveTro</para>
+''' </remarks>
+''' </summary>
+Partial Public Class UserGestellsystemMiveTro
+    Inherits Galnelio.UserControl
+    Implements IUserGestellsystemTyp
+#Region "Fields"
+
+    ''' <summary>
+    ''' Wird zum Ansteuern von Eigenschaften der übergeordneten 
+    ''' Form/des übergeordneten Usercontrols benötigt?
+    ''' </summary>
+    Private m_Parent As FrmGestellsystem
+
+#End Region 'Fields
+
+#Region "Properties"
+
+    ''' <summary>
+    ''' Must be set before erstelleGestellsystemVonGUI runs, which reads Projekt, PVModul and
+    ''' nudAusrichtung through it.
+    ''' </summary>
+    Public Property Parent() As FrmGestellsystem Implements IUserGestellsystemTyp.Parent
+        Get
+            Return Me.m_Parent
+        End Get
+        Set(ByVal value As FrmGestellsystem)
+            Me.m_Parent = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The control hands back itself as the UI to embed.
+    ''' </summary>
+    Public ReadOnly Property MainControl() As Galnelio.UserControl Implements IUserGestellsystemTyp.MainControl
+        Get
+            Return Me
+        End Get
+    End Property
+
+#End Region 'Properties
+
+#Region "Methods"
+
+    Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem
+        Dim l_MiveTroGestellsystem As New PVscout.BaseGestellsystem.MiveTro
+
+        Dim l_DatenDZ As DatenDachzeichnung = CType(DatenDachzeichnung.getInstanz(), DatenDachzeichnung)
+
+        Dim l_Dachhaken As Haken = Nothing
+        Dim l_Schraube As Schraube = Nothing
+        Dim l_SonderbefestigungUndZiegelEntfernen As Boolean = True
+        ' Both rail types come from the same lookup, and no GUI choice changes them in this
+        ' method.
+        Dim l_SchienenTyp As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getSchienentypMiveTro(""), MiveTro.Typ.Schienentyp)
+        Dim l_SchienenTypZweiteLage As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getSchienentypMiveTro(""), MiveTro.Typ.Schienentyp)
+        Dim l_Belegung As Integer = 1
+        Dim l_Ausrichtung As Integer = 0
+        Dim l_Anstellwinkel As Integer = 15
+        Dim l_IstBautenschutzAusParameterEinfuegen As Boolean = False
+        'Bautenschutz
+        Dim l_Bautenschutz As MiveTro.Typ.Bautenschutz = Nothing
+        Dim l_Aufstaenderung As Double = 0
+
+        ' The enabled state of the tilt group decides which inputs are read. Hook, screw and
+        ' occupancy are read only when the group is disabled. Tilt settings are read only when it
+        ' is enabled. Whatever is not read keeps its default, and so does everything when
+        ' p_DatenVonOberflaecheUbernehmen is False.
+        If p_DatenVonOberflaecheUbernehmen AndAlso Not Me.gbAufstaenderung.Enabled Then
+            If Me.cbGestellsystem.SelectedIndex <> -1 Then
+                ' The system number is one-based, so index 0 gives 1. With no selection, the
+                ' number is left unchanged.
+                l_MiveTroGestellsystem.GestellsystemNummer = Me.cbGestellsystem.SelectedIndex + 1
+            End If
+            l_Dachhaken = CType(Me.cbBefestigung.SelectedItem, Haken)
+            If Me.cbSchrauben.Enabled Then
+                l_Schraube = CType(Me.cbSchrauben.SelectedItem, Schraube)
+                If Me.chkSonderbefestigung.Visible AndAlso Me.chkSonderbefestigung.Checked Then
+                    l_SonderbefestigungUndZiegelEntfernen = True
+                End If
+            End If
+            ' This overwrites the default True and the assignment above. Whenever the tilt group
+            ' is disabled, the flag simply follows the checkbox, even if the screw box is disabled
+            ' or the checkbox is hidden.
+            l_SonderbefestigungUndZiegelEntfernen = Me.chkSonderbefestigung.Checked
+            ' Items that are not GestellBelegung are ignored, so occupancy stays 1.
+            If Me.cbGestellBelegung.SelectedItem IsNot Nothing AndAlso TypeOf Me.cbGestellBelegung.SelectedItem Is GestellBelegung Then
+                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).ID
+            End If
+        ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.gbAufstaenderung.Enabled Then
+            l_Ausrichtung = CInt(Me.Parent.nudAusrichtung.Value)
+            l_Anstellwinkel = CInt(Me.nudAnstellwinkel.Value)
+            l_IstBautenschutzAusParameterEinfuegen = Me.chkBautenschutz.Checked
+            l_Bautenschutz = CType(Me.cbBautenschutz.SelectedItem, MiveTro.Typ.Bautenschutz)
+            ' The integer read from the text box is stored as a Double for init.
+            l_Aufstaenderung = CType(Me.txtAufstaenderung, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
+        End If
+
+        Dim l_Projekt As Projekt = Me.Parent.Projekt
+        ' Item1 is the ground snow load and Item2 the wind suction load, both in kN/m².
+        Dim l_Lasten As Tuple(Of Decimal, Decimal) = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(l_Projekt, l_DatenDZ)
+        Dim l_WindSogLast_kN_m2 As Decimal = l_Lasten.Item2
+        Dim l_SchneeBodenLast_kN_m2 As Decimal = l_Lasten.Item1
+        Dim l_Modul As Galnelio.Artikel.PVModul = Me.Parent.PVModul
+        Dim l_SkalierungFaktor As Decimal = CDec(l_DatenDZ.Skalierungfaktor)
+        Dim l_Dachart As Dachart = CType(l_DatenDZ.Dachart, Dachart)
+
+        ' On a flat roof only the two tilt-mount types call init. Any other selection returns the
+        ' object exactly as it was created, without init.
+        If l_Dachart = Dachart.FLACHDACH Then
+            If CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG Then
+                ' Only the south-facing tilt mount resets the elevation to 0. The east-west
+                ' variant below keeps the value read from the text box.
+                l_Aufstaenderung = 0
+                l_MiveTroGestellsystem.init(MiveTro.Typ.Gestellsystem.AUFSTAENDERUNG,
+                                       l_Modul, l_WindSogLast_kN_m2,
+                                       l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
+                                       l_DatenDZ.Dachdeckung, l_DatenDZ.GetDachkonstruktion,
+                                       l_Dachhaken, l_Schraube, l_SonderbefestigungUndZiegelEntfernen,
+                                       l_SchienenTyp, l_SchienenTypZweiteLage, False,
+                                       l_Belegung, l_Ausrichtung, l_Anstellwinkel,
+                                       l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
+            ElseIf CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG_OSTWEST Then
+                'so wegen der Pfettenbreite spielt das Dach eine Rolle
+                l_MiveTroGestellsystem.init(MiveTro.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST,
+                                       l_Modul, l_WindSogLast_kN_m2,
+                                       l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
+                                       l_DatenDZ.Dachdeckung, l_DatenDZ.GetDachkonstruktion,
+                                       l_Dachhaken, l_Schraube, l_SonderbefestigungUndZiegelEntfernen,
+                                       l_SchienenTyp, l_SchienenTypZweiteLage, False,
+                                       l_Belegung, l_Ausrichtung, l_Anstellwinkel,
+                                       l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
+            End If
+        Else
+            ' On pitched roofs, a single-layer system passes Nothing as the second rail type. Only
+            ' the two-layer system gets the second rail.
+            If CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG Then
+                l_MiveTroGestellsystem.init(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem,
+                                       l_Modul, l_WindSogLast_kN_m2,
+                                       l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
+                                       l_DatenDZ.Dachdeckung, l_DatenDZ.GetDachkonstruktion,
+                                       l_Dachhaken, l_Schraube, l_SonderbefestigungUndZiegelEntfernen,
+                                       l_SchienenTyp, Nothing, False,
+                                       l_Belegung, l_Ausrichtung, l_Anstellwinkel,
+                                       l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
+            ElseIf CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG Then
+                l_MiveTroGestellsystem.init(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem,
+                                       l_Modul, l_WindSogLast_kN_m2,
+                                       l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
+                                       l_DatenDZ.Dachdeckung, l_DatenDZ.GetDachkonstruktion,
+                                       l_Dachhaken, l_Schraube, l_SonderbefestigungUndZiegelEntfernen,
+                                       l_SchienenTyp, l_SchienenTypZweiteLage, False,
+                                       l_Belegung, l_Ausrichtung, l_Anstellwinkel,
+                                       l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
+            Else
+                ' Any other selection on a pitched roof, including none, is built as a
+                ' single-layer system.
+                l_MiveTroGestellsystem.init(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem,
+                                       l_Modul, l_WindSogLast_kN_m2,
+                                       l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
+                                       l_DatenDZ.Dachdeckung, l_DatenDZ.GetDachkonstruktion,
+                                       l_Dachhaken, l_Schraube, l_SonderbefestigungUndZiegelEntfernen,
+                                       l_SchienenTyp, Nothing, False,
+                                       l_Belegung, l_Ausrichtung, l_Anstellwinkel,
+                                       l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
+            End If
+        End If
+        Return l_MiveTroGestellsystem
+    End Function
+
+    ''' <summary>
+    ''' Returns the hooks that fit the covering, the system type and stock availability. It also
+    ''' decides which system types are offered, through initGestellsystemAnzahlSchienenLagen.
+    ''' </summary>
+    Private Function getBFMsFuerDacheindeckung(ByVal p_Dacheindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Gestellsystemtyp As PVscout.Gestellsystem.Gestellsystemtyp) As List(Of Haken)
+        Dim l_Eindeckung As Dacheindeckung = p_Dacheindeckung
+        ' Tegalit is matched as it is. Bitumen is matched against the hooks listed for corrugated
+        ' fibre cement.
+        If p_Dacheindeckung Is PVscout.Typ.Dacheindeckung.TEGALIT Then
+        ElseIf p_Dacheindeckung Is PVscout.Typ.Dacheindeckung.BITUMEN Then
+            l_Eindeckung = Dacheindeckung.WELLETERNIT
+        End If
+
+        Dim l_Liste As New List(Of Haken)
+        For Each l_BFM As Haken In ModDatenbankMiveTro.getDatabaseHakenMiveTro()
+            'Dacheindeckung prüfen
+            Dim l_PasstDacheindeckung As Boolean = False
+            For Each l_MitGeeigneteDacheindeckung As Dacheindeckung In l_BFM.GeeigneteDacheindeckungstypen
+                If l_Eindeckung.Equals(l_MitGeeigneteDacheindeckung) Then
+                    l_PasstDacheindeckung = True
+                    Exit For
+                End If
+            Next
+            'bei Pfettendach Klemmsystem schienenausrichtung prüfen
+            If p_Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG AndAlso p_Dachkonstruktion Is Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso l_BFM.SchieneAufBfmNurHorizontal Then
+                l_PasstDacheindeckung = False
+            End If
+
+
+            ' A hook is listed only if its display text is not empty, it is available, and the
+            ' covering check passed.
+            If Not String.IsNullOrEmpty(l_BFM.ToString) Then
+                If l_BFM.ArtikelIstVerfuegbar Then
+                    If l_PasstDacheindeckung Then
+                        l_Liste.Add(l_BFM)
+                    End If
+                End If
+            End If
+        Next
+        Return l_Liste
+    End Function
+
+    Private Sub initGestellbelegung()
+        Me.cbGestellBelegung.ResetText()
+        For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegungen(3), GestellBelegung())
+            Me.cbGestellBelegung.Items.Add(l_GestellBelegung)
+        Next
+        If Me.cbGestellBelegung.Items.Count <= 0 Then Return
+        ' The first occupancy is preselected only when the list is not empty, which avoids an
+        ' out-of-range index.
+        Me.cbGestellBelegung.SelectedIndex = 0
+    End Sub
+
+    Private Sub initDachhaken(ByVal p_Dacheindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Gestellsystem As PVscout.Gestellsystem.Gestellsystemtyp)
+        Me.cbBefestigung.Items.Clear()
+        For Each l_BFM As Haken In Me.getBFMsFuerDacheindeckung(p_Dacheindeckung, p_Dachkonstruktion, p_Gestellsystem)
+            Me.cbBefestigung.Items.Add(l_BFM)
+        Next
+        If Me.cbBefestigung.Items.Count <= 0 Then
+            Return
+        End If
+        Me.cbBefestigung.SelectedIndex = 0
+    End Sub
+
+    Private Sub initSchrauben()
+        Me.cbSchrauben.Items.Clear()
+        For Each l_Schraube As Schraube In ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()
+            ' Only non-null wood screws that are in the assortment are offered. No screw is
+            ' preselected, so SelectedItem can stay Nothing.
+            If l_Schraube Is Nothing Then Continue For
+            If Not l_Schraube.IstAuSortiment Then Continue For
+            If l_Schraube.SchraubenArt <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
+            Me.cbSchrauben.Items.Add(l_Schraube)
+        Next
+    End Sub
+
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+
+    End Sub
+
+    Private Sub initBautenschutz()
+        Me.cbBautenschutz.Items.Clear()
+        For Each l_Bautenschutz As MiveTro.Typ.Bautenschutz In CType(PVscout.Gestellsystem.BautenschutzManager.getBautenschutz(), MiveTro.Typ.Bautenschutz())
+            Me.cbBautenschutz.Items.Add(l_Bautenschutz)
+        Next
+        If Me.cbBautenschutz.Items.Count <= 0 Then Return
+        Me.cbBautenschutz.SelectedIndex = 0
+    End Sub
+
+    Private Sub initGestellsystemAnzahlSchienenLagen(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion)
+        Me.cbGestellsystem.Items.Clear()
+
+        For Each l_Gestellsystem As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.MiveTro, p_Dachart, p_Eindeckung)
+            ' Flat roofs list every possible type without a hook check. Pitched roofs list a type
+            ' only if at least one hook passes getBFMsFuerDacheindeckung for it.
+            If p_Dachart = Dachart.FLACHDACH Then
+                Me.cbGestellsystem.Items.Add(l_Gestellsystem)
+                Continue For
+            End If
+            'Wenn es BFMs für diese Eindeckung und Konstruktion gibt
+            If Me.getBFMsFuerDacheindeckung(p_Eindeckung, p_Dachkonstruktion, l_Gestellsystem).Count > 0 Then
+                Me.cbGestellsystem.Items.Add(l_Gestellsystem) 'Gestellsystem anbieten
+            End If
+        Next
+        If Me.cbGestellsystem.Items.Count > 0 Then
+            ' The first type is selected only when at least one was added.
+            Me.cbGestellsystem.SelectedIndex = 0
+        End If
+    End Sub
+
+#End Region 'Methods
+End Class
+#End Region 'Partial Class UserGestellsystemMiveTro

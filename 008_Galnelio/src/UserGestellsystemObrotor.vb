@@ -1,0 +1,174 @@
+Partial Public Class UserGestellsystemObrotor
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+#Region "interface"
+
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung
+        Dim gestell As PVscout.BaseGestellsystem.Obrotor
+        Dim bFlachdach As Boolean
+
+        daten = CType(ModPVscout.AktuelleDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+
+        gestell = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.Obrotor)
+
+        ' A new default rack only carries the given sun angle; every other value stays at its
+        ' default.
+        If gestell Is Nothing Then
+            gestell = New PVscout.BaseGestellsystem.Obrotor
+            gestell.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+        End If
+
+        bFlachdach = False
+
+        'Flachdachaufständerung?
+        If CType(Me.Elternform, FrmGestellsystem).Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
+            bFlachdach = True
+        End If
+
+        DachdatenAnzeigen(daten.Dachbreite, daten.Dachlaenge, daten.Dachneigung)
+
+        ' The first matching flag wins; with no flag set, the first list entry is chosen.
+        If gestell.IstAufstaenderung Then
+            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG
+        ElseIf gestell.IstOstWest Then
+            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST
+        ElseIf gestell.IstTrapezHF Then
+            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
+        ElseIf gestell.IstTrapezQF Then
+            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF
+        Else
+            cbxGestellsystem.SelectedIndex = 0
+        End If
+
+        ListenBefuellen(10)
+        AuswahlAktualisieren()
+        ModulauswahlAktualisieren()
+        EindeckungAktualisieren()
+        SichtbarkeitSetzen()
+
+        If TypeOf gestell.Unterkonstruktion Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+
+            If TypeOf gestell.Unterkonstruktion Is PVscout.Gestellsystem.Obrotor.Trapez Then
+
+                AuswahlAktualisieren()
+
+                ' An exception from setting the profile is ignored; an empty selection is handled
+                ' below.
+                Try
+                    cbxTrapezprofil.SelectedValue = gestell.Trapezprofil
+                Catch ex As Exception
+                End Try
+
+                ' Falls back to the first profile only when the list has entries.
+                If cbxTrapezprofil.Items.Count > 0 Then
+                    If cbxTrapezprofil.SelectedIndex = -1 Then
+                        cbxTrapezprofil.SelectedIndex = 0
+                    End If
+                End If
+
+                chkWindleitblech.Checked = gestell.Windleitblech
+
+            Else
+
+                cbxEigeneWerte.SelectedValue = gestell.EigeneWerte
+
+                If gestell.EigeneWerte = Galnelio.Typ.Entscheidung.JA Then
+                    tSchienenlaenge.Text = gestell.Schienenlaenge.ToString
+                    tSchienenabstand.Text = gestell.Schienenabstand.ToString
+                    tStuetzenabstand.Text = gestell.Stuetzenabstand.ToString
+                    tStuetzenhoehe.Text = gestell.Stuetzenhoehe.ToString
+                End If
+
+                cbxTrapezprofil.SelectedValue = gestell.Profil
+
+                chkWindleitblech.Checked = gestell.Windleitblech
+                chkRueckwand.Checked = gestell.Rueckwand
+                chkSeitenblech.Checked = gestell.Seitenblech
+                chkKabelkanal.Checked = gestell.Kabelkanal
+
+                ' Only exactly 15 selects the second entry, and only if that entry exists. Any
+                ' other angle selects the first.
+                If gestell.Aufstellwinkel = 15D Then
+                    If cbxAufstellwinkel.Items.Count > 1 Then
+                        cbxAufstellwinkel.SelectedIndex = 1
+                    End If
+                Else
+                    cbxAufstellwinkel.SelectedIndex = 0
+                End If
+
+                If gestell.IstAufstaenderung Then
+                    ' A zero height also resets the stored exit distance to zero, so both values
+                    ' are zero.
+                    If gestell.DachausstiegHoehe <> 0 Then
+                        ' The height is scaled by 1000, e.g. a height of 0.5 shows as 500.
+                        napDachausstiegHoehe.Wert = gestell.DachausstiegHoehe * 1000
+                    Else
+                        gestell.DachausstiegAbstand = 0
+                        napDachausstiegHoehe.Wert = gestell.DachausstiegHoehe * 1000
+                    End If
+                End If
+
+                ' If both distances are positive, the second edge-area type is selected. If only
+                ' the edge distance is positive, the first type is selected and the corner is set
+                ' to zero. Otherwise the edge area is off and both fields keep their values.
+                If gestell.Randabstand > 0 AndAlso gestell.Eckabstand > 0 Then
+                    cbxRandbereich.SelectedValue = Galnelio.Typ.Entscheidung.JA
+                    cbxRandbereichArt.SelectedIndex = 1
+                    napRandabstand.Wert = gestell.Randabstand
+                    napEckabstand.Wert = gestell.Eckabstand
+                ElseIf gestell.Randabstand > 0 AndAlso gestell.Eckabstand <= 0 Then
+                    cbxRandbereich.SelectedValue = Galnelio.Typ.Entscheidung.JA
+                    cbxRandbereichArt.SelectedIndex = 0
+                    napRandabstand.Wert = gestell.Randabstand
+                    napEckabstand.Wert = 0
+                Else
+                    cbxRandbereich.SelectedValue = Galnelio.Typ.Entscheidung.NEIN
+                End If
+
+            End If
+
+            ' A project at editing state 0 always starts with one row, whatever count is stored. A
+            ' stored count of zero or less shows as 0.
+            If ModPVscout.g_projekt.Bearbeitungsstand = 0 Then
+                napReihenanzahl.Wert = 1
+            ElseIf gestell.Reihenanzahl > 0 Then
+                napReihenanzahl.Wert = gestell.Reihenanzahl
+            Else
+                napReihenanzahl.Wert = 0
+            End If
+
+        End If
+
+        ' Valid tilt is 1 to 90. Outside that range, the current drawing's tilt is used if it is
+        ' above 1, otherwise the standard tilt. On any exception the field shows "unbekannt".
+        If gestell.Neigungswinkel < 1 Or gestell.Neigungswinkel > 90 Then
+
+            Try
+
+                If Not ModPVscout.AktuelleDachzeichnung Is Nothing AndAlso ModPVscout.AktuelleDachzeichnung.Gestellsystem IsNot Nothing AndAlso ModPVscout.AktuelleDachzeichnung.Gestellsystem.Neigungswinkel > 1 Then
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.AktuelleDachzeichnung.Gestellsystem.Neigungswinkel
+                Else
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.StandardNeigungswinkel
+                End If
+
+            Catch ex As Exception
+                Me.Elternform.napNeigungswinkel.Value = "unbekannt"
+            End Try
+
+        Else
+            Me.Elternform.napNeigungswinkel.Value = gestell.Neigungswinkel
+        End If
+
+        If ModPVscout.ExpertenModus Then
+            ExpertenfelderAnzeigen()
+        End If
+
+        pnlOptionen.Enabled = chkOptionen.Checked
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class UserGestellsystemRALLATIX
+    Inherits Galnelio.UserControl
+
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class UserGestellsystemWelvotiaGarleren
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+End Class

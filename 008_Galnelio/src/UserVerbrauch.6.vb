@@ -1,0 +1,4 @@
+Partial Public Class UserVerbrauch
+    Inherits Galnelio.UserControl
+
+End Class

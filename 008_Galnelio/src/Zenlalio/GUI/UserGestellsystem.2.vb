@@ -1,0 +1,303 @@
+Option Explicit On
+
+Imports System
+
+Imports Galnelio.Typ
+
+Imports PVscout.Dachzeichnung
+Imports PVscout.Gestellsystem.GestellsystemManager
+
+Namespace Zenlalio.GUI
+Partial Public Class UserGestellsystem
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+#Region " Daten aus Gestellsystem auf GUI schreiben "
+
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+
+        Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Dim gestellsystem As PVscout.BaseGestellsystem.Zenlalio
+        Dim istFlachdach As Boolean
+        Dim Datensatz As String
+        Dim gewaehlteSchiene As Zenlalio.Typ.Schienentyp
+
+        datenDachzeichnung = PVscout.Dachzeichnung.DatenDachzeichnung.Instanz
+
+        ' A system that is not a Zenlalio system is treated like no system at all. Only then is
+        ' the passed sun angle applied, to a fresh default system.
+        gestellsystem = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.Zenlalio)
+
+        ' Kein Gestellsystem übergeben: mit Standardwerten arbeiten
+        If gestellsystem Is Nothing Then
+            gestellsystem = New PVscout.BaseGestellsystem.Zenlalio()
+            gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+        End If
+
+        istFlachdach = False
+        ' This control must sit on a FrmGestellsystem, because the cast of ParentForm fails on any
+        ' other parent form.
+        If CType(Me.ParentForm, FrmGestellsystem).Dachart.Equals(Galnelio.Typ.Dachart.FLACHDACH) Then
+            istFlachdach = True
+        End If
+
+        If istFlachdach Then
+            Me.LabelDachart.Text = ""
+            Me.PanelFlachdach.BringToFront()
+        Else
+            Me.LabelDachart.Text = ""
+            Me.PanelSchraegdach.BringToFront()
+        End If
+
+        ' Roof data comes from the shared drawing instance, not from the passed mounting system.
+        Me.DachdatenAnzeigen(datenDachzeichnung.Dach, datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort)
+
+        ' Gestellsystem auswählen
+        If gestellsystem.IstEinlagig Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG
+        ElseIf gestellsystem.IstZweilagig Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+        ElseIf gestellsystem.IstTrfixEinlagigTrapez Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ
+        ElseIf gestellsystem.IstTrfixEinlagigTrapezLang Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG
+        ElseIf gestellsystem.IstTricDuoOstWest Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST
+        ElseIf gestellsystem.IstTricDuoSued10 Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10
+        ElseIf gestellsystem.IstTricDuoSued18 Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18
+        ElseIf gestellsystem.IstTricFboxOstWest Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST
+        ElseIf gestellsystem.IstTricFboxSued Then
+            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED
+        Else
+            Me.ComboBoxGestellsystem.SelectedIndex = 0
+        End If
+
+        Me.FortschrittAnzeigen(10)
+
+        ' Hooks, rails, clamps, spacing, elevation and terrain are only filled for Zenlalio
+        ' frames. Any other frame goes straight to the tilt.
+        If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+
+            Me.LastenAnzeigen(datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort, Nothing)
+
+            ' Haken suchen
+            If gestellsystem.Haken IsNot Nothing AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxHaken.Items.Count - 1
+                    ' Items that are not hooks are skipped before the comparison.
+                    If TypeOf Me.ComboBoxHaken.Items(k) Is Zenlalio.Artikel.Haken AndAlso gestellsystem.Haken.Equals(CType(Me.ComboBoxHaken.Items(k), Zenlalio.Artikel.Haken)) Then
+                        ' Haken in der ComboBox gefunden
+                        Me.ComboBoxHaken.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            ' If the stored hook is missing or not in the list, the first hook is used. An empty
+            ' list leaves nothing selected.
+            If Me.ComboBoxHaken.SelectedIndex = -1 AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
+                Me.ComboBoxHaken.SelectedIndex = 0
+            End If
+
+            ' Rails are filled only after the hook is chosen, so each step works on the lists left
+            ' by the step before.
+            Me.SchienenFuellen()
+
+            ' Schiene suchen
+            If gestellsystem.Schiene IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxSchiene.Items.Count - 1
+                    If CType(Me.ComboBoxSchiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Schiene) Then
+                        ' Schiene in der ComboBox gefunden
+                        Me.ComboBoxSchiene.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            If Me.ComboBoxSchiene.SelectedIndex = -1 AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
+                Me.ComboBoxSchiene.SelectedIndex = 0
+            End If
+
+            ' Querschiene suchen
+            If gestellsystem.Querschiene IsNot Nothing AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxQuerschiene.Items.Count - 1
+                    If CType(Me.ComboBoxQuerschiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Querschiene) Then
+                        ' Querschiene in der ComboBox gefunden
+                        Me.ComboBoxQuerschiene.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            If Me.ComboBoxQuerschiene.SelectedIndex = -1 AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
+                Me.ComboBoxQuerschiene.SelectedIndex = 0
+            End If
+
+            ' The clamp lists are built from the rail stored in the system, not from the rail
+            ' chosen in the combo box, so a missing stored rail is passed on as Nothing.
+            Me.KlemmsystemeFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Schiene)
+
+            ' Klemmsystem suchen
+            If gestellsystem.Klemmsystem IsNot Nothing AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxMittelklemme.Items.Count - 1
+                    If CType(Me.ComboBoxMittelklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Klemmsystem) Then
+                        ' Klemmsystem in der ComboBox gefunden
+                        Me.ComboBoxMittelklemme.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            If Me.ComboBoxMittelklemme.SelectedIndex = -1 AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
+                Me.ComboBoxMittelklemme.SelectedIndex = 0
+            End If
+
+            Me.EndklemmenFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Schiene)
+
+            ' The end clamp list is matched against the same Klemmsystem as the middle clamp list.
+            If gestellsystem.Klemmsystem IsNot Nothing AndAlso Me.ComboBoxEndklemme.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxEndklemme.Items.Count - 1
+                    If CType(Me.ComboBoxEndklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Klemmsystem) Then
+                        ' Klemmsystem in der ComboBox gefunden
+                        Me.ComboBoxEndklemme.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            If Me.ComboBoxEndklemme.SelectedIndex = -1 AndAlso Me.ComboBoxEndklemme.Items.Count > 0 Then
+                Me.ComboBoxEndklemme.SelectedIndex = 0
+            End If
+
+            ' Without a stored rail, the rail chosen in the combo box is applied instead. If that
+            ' list is empty, Nothing is passed on.
+            If gestellsystem.Schiene IsNot Nothing Then
+                Me.SchieneUebernehmen(gestellsystem.Schiene)
+            Else
+                gewaehlteSchiene = Nothing
+                If Me.ComboBoxSchiene.SelectedIndex <> -1 Then
+                    gewaehlteSchiene = CType(Me.ComboBoxSchiene.SelectedItem, Zenlalio.Typ.Schienentyp)
+                End If
+                Me.SchieneUebernehmen(gewaehlteSchiene)
+            End If
+
+            ' Abstand suchen
+            If gestellsystem.Abstand > 0 AndAlso Me.ComboBoxAbstand.Items.Count > 0 Then
+                For k As Integer = 0 To Me.ComboBoxAbstand.Items.Count - 1
+                    ' Entries are compared as text after dividing by 1000, so a stored 2500 must
+                    ' appear in the list as the formatted value of 2.5.
+                    If Me.ComboBoxAbstand.Items(k) = "" & (gestellsystem.Abstand / 1000).ToString("") Then
+                        Me.ComboBoxAbstand.SelectedIndex = k
+                        Exit For
+                    End If
+                Next
+            End If
+
+            Me.TextBoxHoehe.Formatierung.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+
+            ' The list is filled before the search, so the stored elevation is looked up among
+            ' fresh entries.
+            Me.AufstaenderungFuellen()
+
+            Datensatz = ""
+
+            ' Aufständerung je nach Gestell ermitteln
+            If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Hoehe.ToString()
+            End If
+
+            ' Only the four elevated frame types fill Datensatz. For all other frames the
+            ' elevation list keeps whatever AufstaenderungFuellen selected.
+            If Datensatz <> "" Then
+
+                ' Aufständerung suchen
+                If Me.ComboBoxAufstaenderung.Items.Count > 0 Then
+                    For k As Integer = 0 To Me.ComboBoxAufstaenderung.Items.Count - 1
+                        If Me.ComboBoxAufstaenderung.Items(k) = Datensatz Then
+                            ' Aufständerung in der ComboBox gefunden
+                            Me.ComboBoxAufstaenderung.SelectedIndex = k
+                            Exit For
+                        End If
+                    Next
+                End If
+
+                If Me.ComboBoxAufstaenderung.SelectedIndex = -1 AndAlso Me.ComboBoxAufstaenderung.Items.Count > 0 Then
+                    Me.ComboBoxAufstaenderung.SelectedIndex = 0
+                End If
+
+            End If
+
+            ' Arrangement entries must exist before the rear wall choice below can select the
+            ' second entry.
+            Me.AnordnungFuellen()
+
+            If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
+                ' With a rear wall the second entry is chosen, but only if the list has at least
+                ' two entries. Otherwise the filled default stays.
+                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+                    Me.ComboBoxAnordnung.SelectedIndex = 1
+                End If
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
+                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+                    Me.ComboBoxAnordnung.SelectedIndex = 1
+                End If
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
+                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+                    Me.ComboBoxAnordnung.SelectedIndex = 1
+                End If
+            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
+                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+                    Me.ComboBoxAnordnung.SelectedIndex = 1
+                End If
+            End If
+
+            Me.GelaendekategorienFuellen()
+
+            ' Geländekategorie auswählen
+            If Me.ComboBoxGelaendekategorie.Items.Count > 0 AndAlso TypeOf Me.ComboBoxGelaendekategorie.Items(0) Is Galnelio.Standort.Typ.GelaendekategorieVerfeinerung AndAlso CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie IsNot Nothing Then
+                Me.ComboBoxGelaendekategorie.SelectedItem = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie
+            ElseIf Me.ComboBoxGelaendekategorie.Items.Count > 0 Then
+                Me.ComboBoxGelaendekategorie.SelectedIndex = 0
+            End If
+
+        End If
+
+        ' Neigung übernehmen
+        If gestellsystem.Neigung < 1 Or gestellsystem.Neigung > 90 Then
+            ' Setting NumericUpDown.Value outside its Minimum and Maximum throws, so both fallback
+            ' assignments run inside this Try.
+            Try
+                If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz IsNot Nothing AndAlso PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem IsNot Nothing Then
+                    If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung > 1 Then
+                        CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung)
+                        ' Returning here is only possible because the tilt is the last step of the
+                        ' method.
+                        Exit Sub
+                    End If
+                End If
+                CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(PVscout.Dachzeichnung.BaseGestellsystem.StandardNeigung)
+            Catch ex As Exception
+                CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec("")
+            End Try
+        Else
+            CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(gestellsystem.Neigung)
+        End If
+
+    End Sub
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,36 @@
+Namespace Zenlalio.Typ
+
+    Public Class Gestellsystem
+        Inherits Galnelio.Typ.Gestellsystem
+
+        Public Shared ZENLALIO_EINLAGIG As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_ZWEILAGIG As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_EINLAGIG_TRAPEZ As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("")
+
+        Sub New()
+        End Sub
+        Sub New(ByVal p_TextKey As String)
+            MyBase.New(p_TextKey)
+        End Sub
+
+        ''' <summary>
+        ''' Overloads hides any base Copy with this signature, so calls through a
+        ''' Galnelio.Typ.Gestellsystem reference do not reach this method.
+        ''' </summary>
+        Public Overloads Function Copy() As Galnelio.Typ.Gestellsystem
+            ' Only TextKey carries over, and the result is the base type rather than this class.
+            Return New Galnelio.Typ.Gestellsystem(Me.TextKey)
+        End Function
+
+        Public Overrides Function Clone() As Object
+            ' Clone therefore also yields a base-type instance.
+            Return Me.Copy()
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,217 @@
+Option Explicit On
+
+Imports Galnelio.Gestellsystem
+Imports PVscout
+
+Imports Galnelio.Practices
+Imports PVscout.BaseGestellsystem
+Imports PVscout.BaseGestellsystem.elmenia
+Imports PVscout.Gestellsystem.elmenia
+Imports elmenia.GUI
+
+Imports elmenia.Artikel
+Imports elmenia.Typ
+Namespace elmenia.GUI
+Partial Public Class UserGestellsystemAuslastung
+    Inherits Galnelio.UserControl
+    Implements Galnelio.IUserGestellsystemTyp
+
+    ''' <summary>
+    ''' Loads a stored rack configuration into the controls. Anything that is not a elmenia,
+    ''' including Nothing, is replaced by a new default elmenia that carries only the given sun
+    ''' angle.
+    ''' </summary>
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+        Dim myElmenia As PVscout.BaseGestellsystem.elmenia
+        Dim i_Reihe As Integer
+        myElmenia = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.elmenia)
+        Dim i_Reihe_Ausrichtung As Integer
+        Dim i_Reihe_Haken As Integer
+        Dim mySchraube As Artikel.Schraube
+        Dim myStandardSchraube As Artikel.Schraube
+        Dim myHaken As Artikel.Haken
+
+        ' TryCast yields Nothing for other rack types, so every later read goes through this
+        ' default object rather than failing.
+        If myElmenia Is Nothing Then
+            myElmenia = New PVscout.BaseGestellsystem.elmenia()
+            myElmenia.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+        End If
+
+        Me.WerteGeaendert = False
+        ' The parent form must be a FrmGestellsystem, or CType throws here.
+        Me.fuelleDacheindeckungen(CType(Me.ParentForm, FrmGestellsystem).Dachart, ProjektVerwaltung.AktuellesProjekt.Dacheindeckung)
+
+        ' The first matching flag wins. The trapezoid type is tested by class only after all three
+        ' flags are false.
+        If myElmenia.IstAufstaenderungSued Then
+            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_AUFSTAENDERUNG_SUED
+        ElseIf myElmenia.IstEinlagig Then
+            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG
+        ElseIf myElmenia.IstZweilagig Then
+            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG
+        ElseIf myElmenia.Gestellsystem IsNot Nothing AndAlso TypeOf myElmenia.Gestellsystem Is PVscout.Gestellsystem.elmenia.EinlagigTrapez Then
+            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG_TRAPEZ
+        Else
+            Me.cbGestellsystem.SelectedIndex = 0
+        End If
+
+        ' Setting SelectedItem to a value not in the list leaves the index at -1, so the first
+        ' entry is used.
+        If Me.cbGestellsystem.SelectedIndex < 0 Then
+            Me.cbGestellsystem.SelectedIndex = 0
+        End If
+
+        If myElmenia.IstZweilagig Then
+            Me.fuelleSchienenAuswahl(Me.cbSchieneUnten, myElmenia.Schienensystem)
+            Me.fuelleSchienenAuswahl(Me.cbSchieneOben, myElmenia.Schienensystem)
+        Else
+            Me.fuelleSchienenAuswahl(Me.cbSchieneUnten, myElmenia.Schienensystem)
+            Me.fuelleSchienenAuswahl(Me.cbSchieneOben, myElmenia.Schienensystem)
+        End If
+
+        Me.schreibeWerteSchienen(myElmenia.Schienensystem, myElmenia.Schienentyp, myElmenia.SchienentypGt)
+        Me.setzeModul(CType(Me.ParentForm, FrmGestellsystem).PVModul, myElmenia.Schienensystem)
+
+        If myElmenia.Hakentyp IsNot Nothing Then
+            If Me.cbHakentyp.Items.Count > 0 Then
+                For i_Reihe = 0 To Me.cbHakentyp.Items.Count - 1
+                    ' If no entry matches, the selection stays as it was, and the block below
+                    ' still falls back to the first entry.
+                    If Me.cbHakentyp.Items(i_Reihe) = myElmenia.Hakentyp Then
+                        Me.cbHakentyp.SelectedIndex = i_Reihe
+                        Exit For
+                    End If
+                Next
+            End If
+        Else
+            If Me.cbHakentyp.SelectedIndex = -1 Then
+                If Me.cbHakentyp.Items.Count > 0 Then
+                    Me.cbHakentyp.SelectedIndex = 0
+                End If
+            End If
+        End If
+
+        If Me.cbHakentyp.SelectedIndex = -1 Then
+            If Me.cbHakentyp.Items.Count > 0 Then
+                Me.cbHakentyp.SelectedIndex = 0
+            End If
+        End If
+
+        ' This runs before the search below, which only looks at the items cbGestellBelegung holds
+        ' at that moment.
+        Me.aktualisiereGestellBelegung()
+
+        If myElmenia.GestellBelegung IsNot Nothing Then
+            If Me.cbGestellBelegung.Items.Count > 0 Then
+                For i_Reihe_Ausrichtung = 0 To Me.cbGestellBelegung.Items.Count - 1
+                    If CType(Me.cbGestellBelegung.Items(i_Reihe_Ausrichtung), Galnelio.Typ.GestellBelegung).Equals(myElmenia.GestellBelegung) Then
+                        Me.cbGestellBelegung.SelectedIndex = i_Reihe_Ausrichtung
+                        Exit For
+                    End If
+                Next
+            End If
+        Else
+            If Me.cbGestellBelegung.SelectedIndex = -1 Then
+                If Me.cbGestellBelegung.Items.Count > 0 Then
+                    Me.cbGestellBelegung.SelectedIndex = 0
+                End If
+            End If
+        End If
+
+        If Me.cbGestellBelegung.SelectedIndex = -1 Then
+            If Me.cbGestellBelegung.Items.Count > 0 Then
+                Me.cbGestellBelegung.SelectedIndex = 0
+            End If
+        End If
+
+        ' A stored screw enables chkSchraube. Without one, the box is disabled and the list falls
+        ' back to the STANDARDSCHRAUBE article, then to the first entry.
+        If myElmenia.Schraube IsNot Nothing Then
+            Me.chkSchraube.Enabled = True
+            If Me.cbSchraube.Items.Count > 0 Then
+                For i_Reihe_Haken = 0 To Me.cbSchraube.Items.Count - 1
+                    If CType(Me.cbSchraube.Items(i_Reihe_Haken), Artikel.Artikel).Equals(myElmenia.Schraube) Then
+                        Me.cbSchraube.SelectedIndex = i_Reihe_Haken
+                        Exit For
+                    End If
+                Next
+            End If
+        Else
+            If Me.cbSchraube.SelectedIndex = -1 Then
+                If Me.cbSchraube.Items.Count > 0 Then
+                    mySchraube = CType(ArtikelStamm.HoleArtikel("STANDARDSCHRAUBE"), Artikel.Schraube)
+                    If mySchraube IsNot Nothing Then
+                        Me.cbSchraube.SelectedItem = mySchraube
+                    End If
+                End If
+            End If
+            If Me.cbSchraube.SelectedIndex = -1 Then
+                If Me.cbSchraube.Items.Count > 0 Then
+                    Me.cbSchraube.SelectedIndex = 0
+                End If
+            End If
+            Me.chkSchraube.Enabled = False
+        End If
+
+        ' This repeats the fallback for a stored screw that was not found in the list.
+        If Me.cbSchraube.SelectedIndex = -1 Then
+            If Me.cbSchraube.Items.Count > 0 Then
+                myStandardSchraube = CType(ArtikelStamm.HoleArtikel("STANDARDSCHRAUBE"), Artikel.Schraube)
+                If myStandardSchraube IsNot Nothing Then
+                    Me.cbSchraube.SelectedItem = myStandardSchraube
+                End If
+            End If
+        End If
+
+        If Me.cbSchraube.SelectedIndex = -1 Then
+            If Me.cbSchraube.Items.Count > 0 Then
+                Me.cbSchraube.SelectedIndex = 0
+            End If
+        End If
+
+        ' Tilt is valid from 1 to 90 inclusive. Otherwise the project tilt is used only if it is
+        ' above 1, else the default setting. Any exception, such as a value outside the nudNeigung
+        ' range, gives 30.
+        If myElmenia.Neigung < 1 Or myElmenia.Neigung > 90 Then
+            Try
+                If ProjektVerwaltung.AktuellesProjekt IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung > 1 Then
+                    CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
+                Else
+                    CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(Einstellungen.StandardNeigung)
+                End If
+            Catch ex As Exception
+                CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec("30")
+            End Try
+        Else
+            CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(myElmenia.Neigung)
+        End If
+
+        If Me.cbHaken.Enabled Then
+            If Me.cbHaken.SelectedItem IsNot Nothing Then
+                If TypeOf Me.cbHaken.SelectedItem Is Artikel.Haken Then
+                    myHaken = CType(Me.cbHaken.SelectedItem, Artikel.Haken)
+                    If myHaken.MitSchraube Then
+                        Me.chkSchraube.Checked = True
+                    Else
+                        Me.chkSchraube.Enabled = False
+                        Me.chkSchraube.Checked = False
+                    End If
+                End If
+            End If
+        End If
+
+        Me.lblHinweis.Text = ""
+    End Sub
+
+    Private Sub schreibeWerteSchienenBFM(ByVal Dachhaken As Artikel.Haken, ByVal Schienentyp As Typ.Schienentyp, ByVal SchienentypGt As Typ.Schienentyp)
+        schreibeDachHaken(Dachhaken)
+        ' lvHaken must contain at least one item, whose Tag holds a Haken.
+        schreibeZweitenHaken(CType(Me.lvHaken.Items(0).Tag, Artikel.Haken))
+        addeSchienenTyp(Schienentyp, SchienentypGt)
+        schreibeSchienen()
+        ' Drawing comes last so the picture reflects the hooks and rails written above.
+        zeichneBildAuf()
+    End Sub
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace elmenia.GUI
+Partial Class UserGestellsystemAuslastung
+    Inherits Galnelio.UserControl
+
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Partial Class FrmPVSpeicher
+	Inherits FrmDatabase
+
+End Class
