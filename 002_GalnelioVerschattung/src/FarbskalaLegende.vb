@@ -96,8 +96,6 @@ Public Class FarbskalaLegende
 #End Region
 
     Public Sub New()
-        PrepareComponent(Me)
-
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
 
