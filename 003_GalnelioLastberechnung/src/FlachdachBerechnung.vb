@@ -317,7 +317,7 @@ Public Class FlachdachBerechnung
         ' write past the array bounds.
         Dim Tabelle As Decimal(,) = New Decimal(Zeilen.Count - 1, Zeilen(0).Split(";"c).Length - 1) {}
         Dim Zahlenformat As New NumberFormatInfo()
-        Zahlenformat.NumberDecimalSeparator = "<Trennzeichen>"
+        Zahlenformat.NumberDecimalSeparator = "."
 
         Dim Wert As Decimal
         For ZeilenIndex As Integer = 0 To Zeilen.Count - 1

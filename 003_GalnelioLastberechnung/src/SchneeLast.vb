@@ -10,7 +10,7 @@ Friend MustInherit Class SchneeLast
 #Region "Felder"
 
     'MemberVariablen
-    Protected m_Standort As Object
+    Protected m_Standort As Statik.Standort
     ''' <summary>
     ''' Equals and Copy use this field as stored; it is not recomputed.
     ''' </summary>

@@ -10,11 +10,8 @@ Partial Friend MustInherit Class Windlast
 #Region "Felder"
 
     Protected m_IstVereinfachteBerechnungDeutschland As Boolean
-    ''' <summary>
-    ''' Stored as Object, but every read casts to Statik.Dach or Statik.Standort.
-    ''' </summary>
-    Protected m_Dach As Object
-    Protected m_Standort As Object
+    Protected m_Dach As Statik.Dach
+    Protected m_Standort As Statik.Standort
 
 #End Region 'Felder
 

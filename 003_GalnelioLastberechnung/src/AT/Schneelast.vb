@@ -3,7 +3,7 @@ Namespace AT
 ''' Definiert eine Schneelast für Österreich.
 ''' </summary>
 Friend Class Schneelast
-    Inherits Global.SchneeLast
+    Inherits Global.Galnelio.Lastberechnung.SchneeLast
 
     ''' <summary>
     ''' Indexed by snow load zone; the array length also sets the highest allowed zone.

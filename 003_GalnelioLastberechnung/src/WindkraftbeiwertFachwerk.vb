@@ -1,0 +1,6 @@
+''' <summary>
+''' Basis der länderspezifischen Windkraftbeiwerte für Fachwerke.
+''' </summary>
+Class WindkraftbeiwertFachwerk
+
+End Class
