@@ -214,7 +214,7 @@ Public Class AssistentWarteAufErgebnisDerOnlineAktivitaeten
                         Console.WriteLine(String.Concat("Lizenzdatei ", .getLicenseFileName, " konnte nicht gelöscht werden."))
                     End Try
                 ' These two answers, and any state not listed, leave the licence file as it is.
-                Case ModLizenz.stateCheckLicense.Name
+                Case ModLizenz.stateCheckLicense.ServerFehler
                 Case ModLizenz.stateCheckLicense.SeriennummerPasstNichtZumProgrammnamen
             End Select
         End With

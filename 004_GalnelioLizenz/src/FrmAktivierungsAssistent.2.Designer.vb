@@ -1,21 +1,6 @@
 Partial Class FrmAktivierungsAssistent
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents cmdWeiter As System.Windows.Forms.Button
-    Friend WithEvents cmdZurueck As System.Windows.Forms.Button
-    Friend WithEvents grbLizenz As System.Windows.Forms.GroupBox
-    Friend WithEvents txtInfo1 As System.Windows.Forms.TextBox
-    Friend WithEvents lblInfo1 As System.Windows.Forms.Label
-    Friend WithEvents txtInfo3 As System.Windows.Forms.TextBox
-    Friend WithEvents txtInfo2 As System.Windows.Forms.TextBox
-    Friend WithEvents lblInfo3 As System.Windows.Forms.Label
-    Friend WithEvents lblInfo2 As System.Windows.Forms.Label
-    Friend WithEvents grbHinweis As System.Windows.Forms.GroupBox
-    Friend WithEvents txtStatus As System.Windows.Forms.TextBox
-    Friend WithEvents lblStatus As System.Windows.Forms.Label
-    Friend WithEvents txtHinweis As System.Windows.Forms.TextBox
-    Friend WithEvents grbAssistent As System.Windows.Forms.GroupBox
-    Friend WithEvents lblFusszeile As System.Windows.Forms.Label
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
@@ -23,217 +8,221 @@ Partial Class FrmAktivierungsAssistent
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmAktivierungsAssistent))
-        Me.cmdWeiter = New System.Windows.Forms.Button()
-        Me.cmdZurueck = New System.Windows.Forms.Button()
-        Me.grbLizenz = New System.Windows.Forms.GroupBox()
-        Me.txtInfo1 = New System.Windows.Forms.TextBox()
-        Me.lblInfo1 = New System.Windows.Forms.Label()
-        Me.txtInfo3 = New System.Windows.Forms.TextBox()
-        Me.txtInfo2 = New System.Windows.Forms.TextBox()
-        Me.lblInfo3 = New System.Windows.Forms.Label()
-        Me.lblInfo2 = New System.Windows.Forms.Label()
-        Me.grbHinweis = New System.Windows.Forms.GroupBox()
-        Me.txtStatus = New System.Windows.Forms.TextBox()
-        Me.lblStatus = New System.Windows.Forms.Label()
-        Me.txtHinweis = New System.Windows.Forms.TextBox()
-        Me.grbAssistent = New System.Windows.Forms.GroupBox()
-        Me.AssistentErgebnisOnlineDeaktivierung1 = New Global.AssistentErgebnisOnlineDeaktivierung()
-        Me.AssistentAusgabeSeriennummer1 = New Global.AssistentAusgabeSeriennummer()
-        Me.AssistentProxy1 = New Global.AssistentProxy()
-        Me.AssistentTestzeitraum1 = New Global.AssistentTestzeitraum()
-        Me.AssistentOfflineAktivierungPerTelefon1 = New Global.AssistentOfflineAktivierungPerTelefon()
-        Me.AssistentAnforderungPerTelefon1 = New Global.AssistentAnforderungPerTelefon()
-        Me.AssistentAnforderungPerFax1 = New Global.AssistentAnforderungPerFax()
-        Me.AssistentAnforderungPerEmail1 = New Global.AssistentAnforderungPerEmail()
-        Me.AssistentAuswahlAnforderungsMethode1 = New Global.AssistentAuswahlAnforderungsMethode()
-        Me.AssistentErgebnisOfflineAktivierung1 = New Global.AssistentErgebnisOfflineAktivierung()
-        Me.AssistentOfflineAktivierung1 = New Global.AssistentOfflineAktivierung()
-        Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1 = New Global.AssistentWarteAufErgebnisDerOnlineAktivitaeten()
-        Me.AssistentStart1 = New Global.AssistentStart()
-        Me.AssistentEingabeSeriennummer1 = New Global.AssistentEingabeSeriennummer()
-        Me.AssistentErgebnisOnlineAktivierung1 = New Global.AssistentErgebnisOnlineAktivierung()
-        Me.AssistentAnforderungErfolgreich1 = New Global.AssistentAnforderungErfolgreich()
-        Me.AssistentLizenzGueltig1 = New Global.AssistentLizenzGueltig()
-        Me.lblFusszeile = New System.Windows.Forms.Label()
-        Me.grbLizenz.SuspendLayout()
-        Me.grbHinweis.SuspendLayout()
-        Me.grbAssistent.SuspendLayout()
+        Me.buWeiter = New System.Windows.Forms.Button()
+        Me.buZurueck = New System.Windows.Forms.Button()
+        Me.grpProduktinformation = New System.Windows.Forms.GroupBox()
+        Me.tbProduktfirma = New System.Windows.Forms.TextBox()
+        Me.labProduktfirma = New System.Windows.Forms.Label()
+        Me.tbProduktversion = New System.Windows.Forms.TextBox()
+        Me.tbProduktname = New System.Windows.Forms.TextBox()
+        Me.labProduktversion = New System.Windows.Forms.Label()
+        Me.labProduktname = New System.Windows.Forms.Label()
+        Me.grpHinweise = New System.Windows.Forms.GroupBox()
+        Me.tbRestlicheTageBisEndeTest = New System.Windows.Forms.TextBox()
+        Me.labRestlicheTageBisEndeTest = New System.Windows.Forms.Label()
+        Me.labHinweise = New System.Windows.Forms.TextBox()
+        Me.grpOptionen = New System.Windows.Forms.GroupBox()
+        Me.AssistentErgebnisOnlineDeaktivierung1 = New AssistentErgebnisOnlineDeaktivierung()
+        Me.AssistentAusgabeSeriennummer1 = New AssistentAusgabeSeriennummer()
+        Me.AssistentProxy1 = New AssistentProxy()
+        Me.AssistentTestzeitraum1 = New AssistentTestzeitraum()
+        Me.AssistentOfflineAktivierungPerTelefon1 = New AssistentOfflineAktivierungPerTelefon()
+        Me.AssistentAnforderungPerTelefon1 = New AssistentAnforderungPerTelefon()
+        Me.AssistentAnforderungPerFax1 = New AssistentAnforderungPerFax()
+        Me.AssistentAnforderungPerEmail1 = New AssistentAnforderungPerEmail()
+        Me.AssistentAuswahlAnforderungsMethode1 = New AssistentAuswahlAnforderungsMethode()
+        Me.AssistentErgebnisOfflineAktivierung1 = New AssistentErgebnisOfflineAktivierung()
+        Me.AssistentOfflineAktivierung1 = New AssistentOfflineAktivierung()
+        Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1 = New AssistentWarteAufErgebnisDerOnlineAktivitaeten()
+        Me.AssistentStart1 = New AssistentStart()
+        Me.AssistentEingabeSeriennummer1 = New AssistentEingabeSeriennummer()
+        Me.AssistentErgebnisOnlineAktivierung1 = New AssistentErgebnisOnlineAktivierung()
+        Me.AssistentAnforderungErfolgreich1 = New AssistentAnforderungErfolgreich()
+        Me.AssistentLizenzGueltig1 = New AssistentLizenzGueltig()
+        Me.AssistentLizenzUngueltig1 = New AssistentLizenzUngueltig()
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1 = New AssistentVerbindenErgebnisDerOnlineAktivität()
+        Me.labAssemblyVersion = New System.Windows.Forms.Label()
+        Me.grpProduktinformation.SuspendLayout()
+        Me.grpHinweise.SuspendLayout()
+        Me.grpOptionen.SuspendLayout()
         Me.SuspendLayout()
         '
-        'cmdWeiter
+        'buWeiter
         '
-        Me.cmdWeiter.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdWeiter.CausesValidation = False
-        Me.cmdWeiter.Location = New System.Drawing.Point(822, 240)
-        Me.cmdWeiter.Name = "cmdWeiter"
-        Me.cmdWeiter.Size = New System.Drawing.Size(100, 23)
-        Me.cmdWeiter.TabIndex = 8
-        Me.cmdWeiter.Text = "Weiter"
-        Me.cmdWeiter.UseVisualStyleBackColor = True
+        Me.buWeiter.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.buWeiter.CausesValidation = False
+        Me.buWeiter.Location = New System.Drawing.Point(822, 240)
+        Me.buWeiter.Name = "buWeiter"
+        Me.buWeiter.Size = New System.Drawing.Size(100, 23)
+        Me.buWeiter.TabIndex = 8
+        Me.buWeiter.Text = "Weiter"
+        Me.buWeiter.UseVisualStyleBackColor = True
         '
-        'cmdZurueck
+        'buZurueck
         '
-        Me.cmdZurueck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdZurueck.CausesValidation = False
-        Me.cmdZurueck.Location = New System.Drawing.Point(716, 240)
-        Me.cmdZurueck.Name = "cmdZurueck"
-        Me.cmdZurueck.Size = New System.Drawing.Size(100, 23)
-        Me.cmdZurueck.TabIndex = 9
-        Me.cmdZurueck.Text = "Zurück"
-        Me.cmdZurueck.UseVisualStyleBackColor = True
+        Me.buZurueck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.buZurueck.CausesValidation = False
+        Me.buZurueck.Location = New System.Drawing.Point(716, 240)
+        Me.buZurueck.Name = "buZurueck"
+        Me.buZurueck.Size = New System.Drawing.Size(100, 23)
+        Me.buZurueck.TabIndex = 9
+        Me.buZurueck.Text = "Zurück"
+        Me.buZurueck.UseVisualStyleBackColor = True
         '
-        'grbLizenz
+        'grpProduktinformation
         '
-        Me.grbLizenz.Controls.Add(Me.txtInfo1)
-        Me.grbLizenz.Controls.Add(Me.lblInfo1)
-        Me.grbLizenz.Controls.Add(Me.txtInfo3)
-        Me.grbLizenz.Controls.Add(Me.txtInfo2)
-        Me.grbLizenz.Controls.Add(Me.lblInfo3)
-        Me.grbLizenz.Controls.Add(Me.lblInfo2)
-        Me.grbLizenz.Location = New System.Drawing.Point(16, 16)
-        Me.grbLizenz.Name = "grbLizenz"
-        Me.grbLizenz.Size = New System.Drawing.Size(450, 100)
-        Me.grbLizenz.TabIndex = 21
-        Me.grbLizenz.TabStop = False
-        Me.grbLizenz.Text = "Lizenz"
+        Me.grpProduktinformation.Controls.Add(Me.tbProduktfirma)
+        Me.grpProduktinformation.Controls.Add(Me.labProduktfirma)
+        Me.grpProduktinformation.Controls.Add(Me.tbProduktversion)
+        Me.grpProduktinformation.Controls.Add(Me.tbProduktname)
+        Me.grpProduktinformation.Controls.Add(Me.labProduktversion)
+        Me.grpProduktinformation.Controls.Add(Me.labProduktname)
+        Me.grpProduktinformation.Location = New System.Drawing.Point(16, 16)
+        Me.grpProduktinformation.Name = "grpProduktinformation"
+        Me.grpProduktinformation.Size = New System.Drawing.Size(450, 100)
+        Me.grpProduktinformation.TabIndex = 21
+        Me.grpProduktinformation.TabStop = False
+        Me.grpProduktinformation.Text = "Lizenz"
         '
-        'txtInfo1
+        'tbProduktfirma
         '
-        Me.txtInfo1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.tbProduktfirma.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtInfo1.Location = New System.Drawing.Point(160, 20)
-        Me.txtInfo1.Name = "txtInfo1"
-        Me.txtInfo1.ReadOnly = True
-        Me.txtInfo1.Size = New System.Drawing.Size(280, 20)
-        Me.txtInfo1.TabIndex = 7
+        Me.tbProduktfirma.Location = New System.Drawing.Point(160, 20)
+        Me.tbProduktfirma.Name = "tbProduktfirma"
+        Me.tbProduktfirma.ReadOnly = True
+        Me.tbProduktfirma.Size = New System.Drawing.Size(280, 20)
+        Me.tbProduktfirma.TabIndex = 7
         '
-        'lblInfo1
+        'labProduktfirma
         '
-        Me.lblInfo1.Location = New System.Drawing.Point(12, 20)
-        Me.lblInfo1.Margin = New System.Windows.Forms.Padding(8)
-        Me.lblInfo1.Name = "lblInfo1"
-        Me.lblInfo1.Size = New System.Drawing.Size(140, 20)
-        Me.lblInfo1.TabIndex = 6
-        Me.lblInfo1.Text = "lblInfo1"
-        Me.lblInfo1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.labProduktfirma.Location = New System.Drawing.Point(12, 20)
+        Me.labProduktfirma.Margin = New System.Windows.Forms.Padding(8)
+        Me.labProduktfirma.Name = "labProduktfirma"
+        Me.labProduktfirma.Size = New System.Drawing.Size(140, 20)
+        Me.labProduktfirma.TabIndex = 6
+        Me.labProduktfirma.Text = "labProduktfirma"
+        Me.labProduktfirma.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'txtInfo3
+        'tbProduktversion
         '
-        Me.txtInfo3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.tbProduktversion.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtInfo3.Location = New System.Drawing.Point(161, 72)
-        Me.txtInfo3.Name = "txtInfo3"
-        Me.txtInfo3.ReadOnly = True
-        Me.txtInfo3.Size = New System.Drawing.Size(279, 20)
-        Me.txtInfo3.TabIndex = 5
+        Me.tbProduktversion.Location = New System.Drawing.Point(161, 72)
+        Me.tbProduktversion.Name = "tbProduktversion"
+        Me.tbProduktversion.ReadOnly = True
+        Me.tbProduktversion.Size = New System.Drawing.Size(279, 20)
+        Me.tbProduktversion.TabIndex = 5
         '
-        'txtInfo2
+        'tbProduktname
         '
-        Me.txtInfo2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.tbProduktname.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtInfo2.Location = New System.Drawing.Point(161, 46)
-        Me.txtInfo2.Name = "txtInfo2"
-        Me.txtInfo2.ReadOnly = True
-        Me.txtInfo2.Size = New System.Drawing.Size(279, 20)
-        Me.txtInfo2.TabIndex = 4
+        Me.tbProduktname.Location = New System.Drawing.Point(161, 46)
+        Me.tbProduktname.Name = "tbProduktname"
+        Me.tbProduktname.ReadOnly = True
+        Me.tbProduktname.Size = New System.Drawing.Size(279, 20)
+        Me.tbProduktname.TabIndex = 4
         '
-        'lblInfo3
+        'labProduktversion
         '
-        Me.lblInfo3.Location = New System.Drawing.Point(12, 72)
-        Me.lblInfo3.Name = "lblInfo3"
-        Me.lblInfo3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.lblInfo3.Size = New System.Drawing.Size(140, 20)
-        Me.lblInfo3.TabIndex = 2
-        Me.lblInfo3.Text = "lblInfo3"
-        Me.lblInfo3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.labProduktversion.Location = New System.Drawing.Point(12, 72)
+        Me.labProduktversion.Name = "labProduktversion"
+        Me.labProduktversion.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.labProduktversion.Size = New System.Drawing.Size(140, 20)
+        Me.labProduktversion.TabIndex = 2
+        Me.labProduktversion.Text = "labProduktversion"
+        Me.labProduktversion.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'lblInfo2
+        'labProduktname
         '
-        Me.lblInfo2.Location = New System.Drawing.Point(12, 46)
-        Me.lblInfo2.Name = "lblInfo2"
-        Me.lblInfo2.Size = New System.Drawing.Size(140, 20)
-        Me.lblInfo2.TabIndex = 1
-        Me.lblInfo2.Text = "lblInfo2"
-        Me.lblInfo2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.labProduktname.Location = New System.Drawing.Point(12, 46)
+        Me.labProduktname.Name = "labProduktname"
+        Me.labProduktname.Size = New System.Drawing.Size(140, 20)
+        Me.labProduktname.TabIndex = 1
+        Me.labProduktname.Text = "labProduktname"
+        Me.labProduktname.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'grbHinweis
+        'grpHinweise
         '
-        Me.grbHinweis.Controls.Add(Me.txtStatus)
-        Me.grbHinweis.Controls.Add(Me.lblStatus)
-        Me.grbHinweis.Controls.Add(Me.txtHinweis)
-        Me.grbHinweis.Location = New System.Drawing.Point(16, 128)
-        Me.grbHinweis.Margin = New System.Windows.Forms.Padding(8)
-        Me.grbHinweis.Name = "grbHinweis"
-        Me.grbHinweis.Size = New System.Drawing.Size(450, 100)
-        Me.grbHinweis.TabIndex = 25
-        Me.grbHinweis.TabStop = False
-        Me.grbHinweis.Text = "Hinweis"
+        Me.grpHinweise.Controls.Add(Me.tbRestlicheTageBisEndeTest)
+        Me.grpHinweise.Controls.Add(Me.labRestlicheTageBisEndeTest)
+        Me.grpHinweise.Controls.Add(Me.labHinweise)
+        Me.grpHinweise.Location = New System.Drawing.Point(16, 128)
+        Me.grpHinweise.Margin = New System.Windows.Forms.Padding(8)
+        Me.grpHinweise.Name = "grpHinweise"
+        Me.grpHinweise.Size = New System.Drawing.Size(450, 100)
+        Me.grpHinweise.TabIndex = 25
+        Me.grpHinweise.TabStop = False
+        Me.grpHinweise.Text = "Hinweis"
         '
-        'txtStatus
+        'tbRestlicheTageBisEndeTest
         '
-        Me.txtStatus.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.tbRestlicheTageBisEndeTest.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtStatus.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtStatus.ForeColor = System.Drawing.Color.Red
-        Me.txtStatus.Location = New System.Drawing.Point(373, 66)
-        Me.txtStatus.Name = "txtStatus"
-        Me.txtStatus.ReadOnly = True
-        Me.txtStatus.Size = New System.Drawing.Size(66, 20)
-        Me.txtStatus.TabIndex = 12
-        Me.txtStatus.Text = "0"
-        Me.txtStatus.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.tbRestlicheTageBisEndeTest.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tbRestlicheTageBisEndeTest.ForeColor = System.Drawing.Color.Red
+        Me.tbRestlicheTageBisEndeTest.Location = New System.Drawing.Point(373, 66)
+        Me.tbRestlicheTageBisEndeTest.Name = "tbRestlicheTageBisEndeTest"
+        Me.tbRestlicheTageBisEndeTest.ReadOnly = True
+        Me.tbRestlicheTageBisEndeTest.Size = New System.Drawing.Size(66, 20)
+        Me.tbRestlicheTageBisEndeTest.TabIndex = 12
+        Me.tbRestlicheTageBisEndeTest.Text = "0"
+        Me.tbRestlicheTageBisEndeTest.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'lblStatus
+        'labRestlicheTageBisEndeTest
         '
-        Me.lblStatus.ForeColor = System.Drawing.Color.Red
-        Me.lblStatus.Location = New System.Drawing.Point(11, 66)
-        Me.lblStatus.Name = "lblStatus"
-        Me.lblStatus.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.lblStatus.Size = New System.Drawing.Size(356, 20)
-        Me.lblStatus.TabIndex = 11
-        Me.lblStatus.Text = "lblStatus"
-        Me.lblStatus.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.labRestlicheTageBisEndeTest.ForeColor = System.Drawing.Color.Red
+        Me.labRestlicheTageBisEndeTest.Location = New System.Drawing.Point(11, 66)
+        Me.labRestlicheTageBisEndeTest.Name = "labRestlicheTageBisEndeTest"
+        Me.labRestlicheTageBisEndeTest.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.labRestlicheTageBisEndeTest.Size = New System.Drawing.Size(356, 20)
+        Me.labRestlicheTageBisEndeTest.TabIndex = 11
+        Me.labRestlicheTageBisEndeTest.Text = "labRestlicheTageBisEndeTest"
+        Me.labRestlicheTageBisEndeTest.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'txtHinweis
+        'labHinweise
         '
-        Me.txtHinweis.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.labHinweise.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtHinweis.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.txtHinweis.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtHinweis.Location = New System.Drawing.Point(12, 20)
-        Me.txtHinweis.Multiline = True
-        Me.txtHinweis.Name = "txtHinweis"
-        Me.txtHinweis.ReadOnly = True
-        Me.txtHinweis.Size = New System.Drawing.Size(428, 74)
-        Me.txtHinweis.TabIndex = 9
-        Me.txtHinweis.Text = resources.GetString("txtHinweis.Text")
+        Me.labHinweise.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.labHinweise.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.labHinweise.Location = New System.Drawing.Point(12, 20)
+        Me.labHinweise.Multiline = True
+        Me.labHinweise.Name = "labHinweise"
+        Me.labHinweise.ReadOnly = True
+        Me.labHinweise.Size = New System.Drawing.Size(428, 74)
+        Me.labHinweise.TabIndex = 9
+        Me.labHinweise.Text = resources.GetString("labHinweise.Text")
         '
-        'grbAssistent
+        'grpOptionen
         '
-        Me.grbAssistent.Controls.Add(Me.AssistentErgebnisOnlineDeaktivierung1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAusgabeSeriennummer1)
-        Me.grbAssistent.Controls.Add(Me.AssistentProxy1)
-        Me.grbAssistent.Controls.Add(Me.AssistentTestzeitraum1)
-        Me.grbAssistent.Controls.Add(Me.AssistentOfflineAktivierungPerTelefon1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAnforderungPerTelefon1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAnforderungPerFax1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAnforderungPerEmail1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAuswahlAnforderungsMethode1)
-        Me.grbAssistent.Controls.Add(Me.AssistentErgebnisOfflineAktivierung1)
-        Me.grbAssistent.Controls.Add(Me.AssistentOfflineAktivierung1)
-        Me.grbAssistent.Controls.Add(Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1)
-        Me.grbAssistent.Controls.Add(Me.AssistentStart1)
-        Me.grbAssistent.Controls.Add(Me.AssistentEingabeSeriennummer1)
-        Me.grbAssistent.Controls.Add(Me.AssistentErgebnisOnlineAktivierung1)
-        Me.grbAssistent.Controls.Add(Me.AssistentAnforderungErfolgreich1)
-        Me.grbAssistent.Controls.Add(Me.AssistentLizenzGueltig1)
-        Me.grbAssistent.Location = New System.Drawing.Point(477, 16)
-        Me.grbAssistent.Margin = New System.Windows.Forms.Padding(8)
-        Me.grbAssistent.Name = "grbAssistent"
-        Me.grbAssistent.Size = New System.Drawing.Size(445, 212)
-        Me.grbAssistent.TabIndex = 26
-        Me.grbAssistent.TabStop = False
-        Me.grbAssistent.Text = "Assistent"
+        Me.grpOptionen.Controls.Add(Me.AssistentErgebnisOnlineDeaktivierung1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAusgabeSeriennummer1)
+        Me.grpOptionen.Controls.Add(Me.AssistentProxy1)
+        Me.grpOptionen.Controls.Add(Me.AssistentTestzeitraum1)
+        Me.grpOptionen.Controls.Add(Me.AssistentOfflineAktivierungPerTelefon1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAnforderungPerTelefon1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAnforderungPerFax1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAnforderungPerEmail1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAuswahlAnforderungsMethode1)
+        Me.grpOptionen.Controls.Add(Me.AssistentErgebnisOfflineAktivierung1)
+        Me.grpOptionen.Controls.Add(Me.AssistentOfflineAktivierung1)
+        Me.grpOptionen.Controls.Add(Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1)
+        Me.grpOptionen.Controls.Add(Me.AssistentStart1)
+        Me.grpOptionen.Controls.Add(Me.AssistentEingabeSeriennummer1)
+        Me.grpOptionen.Controls.Add(Me.AssistentErgebnisOnlineAktivierung1)
+        Me.grpOptionen.Controls.Add(Me.AssistentAnforderungErfolgreich1)
+        Me.grpOptionen.Controls.Add(Me.AssistentLizenzGueltig1)
+        Me.grpOptionen.Controls.Add(Me.AssistentLizenzUngueltig1)
+        Me.grpOptionen.Controls.Add(Me.AssistentVerbindenErgebnisDerOnlineAktivität1)
+        Me.grpOptionen.Location = New System.Drawing.Point(477, 16)
+        Me.grpOptionen.Margin = New System.Windows.Forms.Padding(8)
+        Me.grpOptionen.Name = "grpOptionen"
+        Me.grpOptionen.Size = New System.Drawing.Size(445, 212)
+        Me.grpOptionen.TabIndex = 26
+        Me.grpOptionen.TabStop = False
+        Me.grpOptionen.Text = "Assistent"
         '
         'AssistentErgebnisOnlineDeaktivierung1
         '
@@ -248,7 +237,6 @@ Partial Class FrmAktivierungsAssistent
         Me.AssistentAusgabeSeriennummer1.Beschreibung = "Seriennummer"
         Me.AssistentAusgabeSeriennummer1.Location = New System.Drawing.Point(8, 20)
         Me.AssistentAusgabeSeriennummer1.Name = "AssistentAusgabeSeriennummer1"
-        Me.AssistentAusgabeSeriennummer1.Seriennummer = Nothing
         Me.AssistentAusgabeSeriennummer1.Size = New System.Drawing.Size(430, 190)
         Me.AssistentAusgabeSeriennummer1.TabIndex = 17
         '
@@ -257,7 +245,6 @@ Partial Class FrmAktivierungsAssistent
         Me.AssistentProxy1.Beschreibung = "Proxy"
         Me.AssistentProxy1.Location = New System.Drawing.Point(8, 20)
         Me.AssistentProxy1.Name = "AssistentProxy1"
-        Me.AssistentProxy1.Proxy = Nothing
         Me.AssistentProxy1.Size = New System.Drawing.Size(430, 190)
         Me.AssistentProxy1.TabIndex = 13
         '
@@ -327,7 +314,7 @@ Partial Class FrmAktivierungsAssistent
         '
         'AssistentWarteAufErgebnisDerOnlineAktivitaeten1
         '
-        Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1.ArtDerOnlineAktivitaet = Global.AssistentWarteAufErgebnisDerOnlineAktivitaeten.enumArtDerOnlineAktivitaet.Unbekannt
+        Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1.ArtDerOnlineAktivitaet = AssistentWarteAufErgebnisDerOnlineAktivitaeten.enumArtDerOnlineAktivitaet.Unbekannt
         Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1.Beschreibung = "Warte auf Ergebnis"
         Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1.Location = New System.Drawing.Point(8, 20)
         Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1.Name = "AssistentWarteAufErgebnisDerOnlineAktivitaeten1"
@@ -347,7 +334,6 @@ Partial Class FrmAktivierungsAssistent
         Me.AssistentEingabeSeriennummer1.Beschreibung = "Seriennummer"
         Me.AssistentEingabeSeriennummer1.Location = New System.Drawing.Point(8, 20)
         Me.AssistentEingabeSeriennummer1.Name = "AssistentEingabeSeriennummer1"
-        Me.AssistentEingabeSeriennummer1.Seriennummer = Nothing
         Me.AssistentEingabeSeriennummer1.Size = New System.Drawing.Size(430, 190)
         Me.AssistentEingabeSeriennummer1.TabIndex = 3
         '
@@ -375,40 +361,56 @@ Partial Class FrmAktivierungsAssistent
         Me.AssistentLizenzGueltig1.Size = New System.Drawing.Size(430, 190)
         Me.AssistentLizenzGueltig1.TabIndex = 14
         '
-        'lblFusszeile
+        'AssistentLizenzUngueltig1
         '
-        Me.lblFusszeile.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lblFusszeile.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!)
-        Me.lblFusszeile.Location = New System.Drawing.Point(25, 240)
-        Me.lblFusszeile.Name = "lblFusszeile"
-        Me.lblFusszeile.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.lblFusszeile.Size = New System.Drawing.Size(431, 20)
-        Me.lblFusszeile.TabIndex = 8
-        Me.lblFusszeile.Text = "lblFusszeile"
-        Me.lblFusszeile.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.AssistentLizenzUngueltig1.Beschreibung = "Lizenz ungültig"
+        Me.AssistentLizenzUngueltig1.Location = New System.Drawing.Point(8, 20)
+        Me.AssistentLizenzUngueltig1.Name = "AssistentLizenzUngueltig1"
+        Me.AssistentLizenzUngueltig1.Size = New System.Drawing.Size(430, 190)
+        Me.AssistentLizenzUngueltig1.TabIndex = 19
+        '
+        'AssistentVerbindenErgebnisDerOnlineAktivität1
+        '
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1.Beschreibung = "Verbindung"
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1.Location = New System.Drawing.Point(8, 20)
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1.Name = "AssistentVerbindenErgebnisDerOnlineAktivität1"
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1.Size = New System.Drawing.Size(430, 190)
+        Me.AssistentVerbindenErgebnisDerOnlineAktivität1.TabIndex = 20
+        '
+        'labAssemblyVersion
+        '
+        Me.labAssemblyVersion.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.labAssemblyVersion.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!)
+        Me.labAssemblyVersion.Location = New System.Drawing.Point(25, 240)
+        Me.labAssemblyVersion.Name = "labAssemblyVersion"
+        Me.labAssemblyVersion.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.labAssemblyVersion.Size = New System.Drawing.Size(431, 20)
+        Me.labAssemblyVersion.TabIndex = 8
+        Me.labAssemblyVersion.Text = "labAssemblyVersion"
+        Me.labAssemblyVersion.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'FrmAktivierungsAssistent
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(930, 269)
-        Me.Controls.Add(Me.lblFusszeile)
-        Me.Controls.Add(Me.grbAssistent)
-        Me.Controls.Add(Me.grbHinweis)
-        Me.Controls.Add(Me.grbLizenz)
-        Me.Controls.Add(Me.cmdZurueck)
-        Me.Controls.Add(Me.cmdWeiter)
+        Me.Controls.Add(Me.labAssemblyVersion)
+        Me.Controls.Add(Me.grpOptionen)
+        Me.Controls.Add(Me.grpHinweise)
+        Me.Controls.Add(Me.grpProduktinformation)
+        Me.Controls.Add(Me.buZurueck)
+        Me.Controls.Add(Me.buWeiter)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "FrmAktivierungsAssistent"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "FrmAktivierungsAssistent"
-        Me.grbLizenz.ResumeLayout(False)
-        Me.grbLizenz.PerformLayout()
-        Me.grbHinweis.ResumeLayout(False)
-        Me.grbHinweis.PerformLayout()
-        Me.grbAssistent.ResumeLayout(False)
+        Me.grpProduktinformation.ResumeLayout(False)
+        Me.grpProduktinformation.PerformLayout()
+        Me.grpHinweise.ResumeLayout(False)
+        Me.grpHinweise.PerformLayout()
+        Me.grpOptionen.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -136,17 +136,15 @@ Partial Public Class FrmAktivierungsAssistent
     End Sub
 
     Friend Sub doSaveFaxToGetActivationCode(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_filenameAktivierungsFax As String, ByVal p_FaxVorlageAnzeigen As Boolean)
-        ' The hardware IDs go out in the order HDD1, motherboard, CPU, the same order the licence
-        ' check uses.
-        RaiseEvent SaveFaxToGetActivationCode(p_sender, p_e, p_filenameAktivierungsFax, p_FaxVorlageAnzeigen, NameOfLicense, titleMailToGetActivationCode, LicensedProduct, titleWebShop, bodyWebShop, Me.getHDD1, Me.getMotherboard, Me.getCPU)
+        RaiseEvent SaveFaxToGetActivationCode(p_sender, p_e, p_filenameAktivierungsFax, p_FaxVorlageAnzeigen, LicensedProduct, Me.tbProduktversion.Text, Me.getSeriennummer, Me.getFaxnummer, Me.getEmail, Me.getCPU, Me.getMotherboard, Me.getHDD1)
     End Sub
 
     Friend Sub doSendEmailToGetActivationCode(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent SendEmailToGetActivationCode(p_sender, p_e, NameOfLicense, titleMailToGetActivationCode, LicensedProduct, titleWebShop, bodyWebShop, Me.getHDD1, Me.getMotherboard, Me.getCPU)
+        RaiseEvent SendEmailToGetActivationCode(p_sender, p_e, LicensedProduct, Me.tbProduktversion.Text, Me.getSeriennummer, Me.getFaxnummer, Me.getEmail, Me.getCPU, Me.getMotherboard, Me.getHDD1)
     End Sub
 
     Friend Sub doStartOfflineActivation(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent StartOfflineActivation(p_sender, p_e, getLicenseFileName, Me.getSeriennummerMuster, LicensedProduct, Me.getHDD1, Me.getMotherboard, Me.getCPU)
+        RaiseEvent StartOfflineActivation(p_sender, p_e, getLicenseFileName, Me.getAktivierungscode, Me.getSeriennummer, Me.getCPU, Me.getMotherboard, Me.getHDD1)
     End Sub
 
     Friend Sub doWeiterTesten(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
@@ -229,9 +227,9 @@ Partial Public Class FrmAktivierungsAssistent
 
     ''' <summary>
     ''' Closing is always cancelled first and only allowed after the user answers Yes to the
-    ''' confirmation prompt; Close is then called again from inside this handler.
+    ''' confirmation prompt.
     ''' </summary>
-    Private Sub FrmAktivierungsAssistent_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub FrmAktivierungsAssistent_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' bisher kann man die Maske einfach nach schließen
         e.Cancel = True
 
@@ -242,36 +240,23 @@ Partial Public Class FrmAktivierungsAssistent
             If m_isNeverEndingDemo OrElse Not Me.DialogResult = Windows.Forms.DialogResult.OK Then
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
             End If
-            Me.Close()
+            e.Cancel = False
         End If
     End Sub
 
-    Private Sub FrmAktivierungsAssistent_Load(ByVal sender As Object, ByVal e As EventArgs)
-        Me.Navigation(Me.AssistentBase1, True, m_funcGetText(5294), AssistentBase.enumHeadlineStatus.Positiv)
+    Private Sub FrmAktivierungsAssistent_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Me.Navigation(Me.AssistentStart1, True, m_funcGetText(5294), AssistentBase.enumHeadlineStatus.Positiv)
 
         CheckBoxAllowClosing(Me)
 
-        pLeft.Visible = True
-
-        ' Without manual activation the URL and text buttons stay hidden and the emergency setup
-        ' guide is shown instead.
-        If Not Me.isManualActivation Then
-            ' für automatisches Testen nie die URL Files und Textdokumente anlegen
-            Me.buURL.Visible = False
-            Me.buTXT.Visible = False
-            Me.GroupBoxEinrichtungsAnleitungNotbetrieb.Visible = True
-        Else
-            Me.buURL.Visible = True
-            Me.buTXT.Visible = True
-            Me.GroupBoxEinrichtungsAnleitungNotbetrieb.Visible = False
-        End If
+        grpProduktinformation.Visible = True
     End Sub
 
-    Private Sub buWeiter_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub buWeiter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buWeiter.Click
         weiter(e)
     End Sub
 
-    Private Sub buZurueck_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub buZurueck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buZurueck.Click
         zurueck()
     End Sub
 

@@ -5,14 +5,6 @@ Imports Galnelio.Web.ModWebFunktionen
 Partial Public Class FrmAktivierungsAssistent
     Inherits Form
 
-    Private m_verlaufAssistentBase As Collections.Generic.List(Of AssistentBase)
-
-    Private m_isNeverEndingDemo As Boolean
-
-    Private m_InstallationsDatum As DateTime
-
-    Private m_funcGetText As ModFrmAktivierungsAssistent.delegateGetText
-
 
 #Region " Navigation "
 
@@ -50,7 +42,7 @@ Partial Public Class FrmAktivierungsAssistent
 
         ' Zurück is enabled only once at least two pages are in the history, so the first page
         ' never offers it.
-        Me.btnZurueck.Enabled = (m_verlaufAssistentBase.Count > 1)
+        Me.buZurueck.Enabled = (m_verlaufAssistentBase.Count > 1)
 
         ' This must be set before SetHeadline and the type checks below, which read
         ' aktuellerAssistent.
@@ -60,24 +52,24 @@ Partial Public Class FrmAktivierungsAssistent
 
         If TypeOf (aktuellerAssistent) Is AssistentLizenzGueltig Then
             If m_isNeverEndingDemo Then
-                lblText.Text = "" & m_funcGetText("Alternativ kann das Programm auch ohne Aktivierung zu Demonstrationszwecken verwendet werden, indem Aktivierung in diesem Assistent übersprungen wird.") & "<p>" & _
+                labHinweise.Text = "" & m_funcGetText("Alternativ kann das Programm auch ohne Aktivierung zu Demonstrationszwecken verwendet werden, indem Aktivierung in diesem Assistent übersprungen wird.") & "<p>" & _
                                m_funcGetText("Hierzu stehen Ihnen alle Funktionen des Pro-Modules im Demo-Betrieb zur Verfügung. Die Funktionalitaet des Programms wird dabei nicht beschränkt - weder Verwendungszweck noch Verwendungsart oder Verwendungszeitraum! ") & _
                                LizenzGueltigBis.ToShortDateString
             Else
-                lblText.Text = "" & m_funcGetText("Dann kann Ihnen keiner verbieten, das Pro-Modules ihres Programms nach eigenem Ermessen nutzen zu dürfen, nachdem Sie es gekauft haben.") & "<p>" & _
+                labHinweise.Text = "" & m_funcGetText("Dann kann Ihnen keiner verbieten, das Pro-Modules ihres Programms nach eigenem Ermessen nutzen zu dürfen, nachdem Sie es gekauft haben.") & "<p>" & _
                                m_funcGetText("Hierzu stehen Ihnen alle Funktionen des Pro-Modules im Demo-Betrieb zur Verfügung. Die Funktionalitaet des Programms wird dabei nicht beschränkt - weder Verwendungszweck noch Verwendungsart oder Verwendungszeitraum! ") & _
                                m_InstallationsDatum.ToShortDateString & LizenzGueltigBis.ToShortDateString
             End If
 
-            lblEingabe.Visible = False
-            txtEingabe.Visible = False
+            labRestlicheTageBisEndeTest.Visible = False
+            tbRestlicheTageBisEndeTest.Visible = False
 
         ElseIf TypeOf (aktuellerAssistent) Is AssistentTestzeitraum Then
             If m_isNeverEndingDemo Then
-                lblText.Text = "" & m_funcGetText("So bekommen Sie zumindest erst mal einen groben Überblick über die Optik und das Verhalten des Programms.") & "<p>" & _
+                labHinweise.Text = "" & m_funcGetText("So bekommen Sie zumindest erst mal einen groben Überblick über die Optik und das Verhalten des Programms.") & "<p>" & _
                                m_funcGetText("Falls Sie sich erst mal nur über das Programm informieren wollen, oder Sie fragen sich noch, ob das Programm auch so funktioniert, wie Sie sich das vorstellen, dann sollten Sie das Pro-Modul jetzt zu Testzwecken vorübergehend aktivieren.")
             Else
-                lblText.Text = "" & m_funcGetText("Ohne Aktivierung kann das Programm auch vorübergehend erst einmal zu Testzwecken über den Aktivierungsassistenten installieren.") & "<p>" & _
+                labHinweise.Text = "" & m_funcGetText("Ohne Aktivierung kann das Programm auch vorübergehend erst einmal zu Testzwecken über den Aktivierungsassistenten installieren.") & "<p>" & _
                                m_funcGetText("Falls Sie sich erst mal nur über das Programm informieren wollen, oder Sie fragen sich noch, ob das Programm auch so funktioniert, wie Sie sich das vorstellen, dann sollten Sie das Pro-Modul jetzt zu Testzwecken vorübergehend aktivieren.") & "<p>" & _
                                m_funcGetText("Danach müssen Sie es jedoch kaufen, um das Programm weiter verwenden zu dürfen. Pro-Modul aktivieren lässt sich das bis zum ") & _
                                m_InstallationsDatum.ToShortDateString
@@ -85,25 +77,25 @@ Partial Public Class FrmAktivierungsAssistent
 
             ' The input field is shown only on the trial page, and only when the demo is not
             ' never-ending.
-            lblEingabe.Visible = Not m_isNeverEndingDemo
-            txtEingabe.Visible = Not m_isNeverEndingDemo
+            labRestlicheTageBisEndeTest.Visible = Not m_isNeverEndingDemo
+            tbRestlicheTageBisEndeTest.Visible = Not m_isNeverEndingDemo
 
         Else
 
-            lblText.Text = "" & m_funcGetText("Was wollen Sie im Aktivierungsassistenten tun?") & "<p>" & _
+            labHinweise.Text = "" & m_funcGetText("Was wollen Sie im Aktivierungsassistenten tun?") & "<p>" & _
                            m_funcGetText("Pro-Modul kaufen") & "<p>" & _
                            m_funcGetText("Pro-Modul aktivieren")
 
-            lblEingabe.Visible = False
-            txtEingabe.Visible = False
+            labRestlicheTageBisEndeTest.Visible = False
+            tbRestlicheTageBisEndeTest.Visible = False
         End If
 
         ' Weiter depends only on the text, not on visibility, so a hidden field with leftover text
         ' still enables it.
-        If txtEingabe.Text <> "" Then
-            ucNavigation.btnWeiter.Enabled = True
+        If tbRestlicheTageBisEndeTest.Text <> "" Then
+            buWeiter.Enabled = True
         Else
-            ucNavigation.btnWeiter.Enabled = False
+            buWeiter.Enabled = False
         End If
     End Sub
 

@@ -48,6 +48,8 @@ Partial Class FrmAktivierungsAssistent
     Friend WithEvents AssistentErgebnisOnlineAktivierung1 As AssistentErgebnisOnlineAktivierung
     Friend WithEvents AssistentAusgabeSeriennummer1 As AssistentAusgabeSeriennummer
     Friend WithEvents AssistentErgebnisOnlineDeaktivierung1 As AssistentErgebnisOnlineDeaktivierung
+    Friend WithEvents AssistentLizenzUngueltig1 As AssistentLizenzUngueltig
+    Friend WithEvents AssistentVerbindenErgebnisDerOnlineAktivität1 As AssistentVerbindenErgebnisDerOnlineAktivität
     Friend WithEvents labAssemblyVersion As System.Windows.Forms.Label
 
     Public Event GoToWebShop As GoToWebShopEventHandler

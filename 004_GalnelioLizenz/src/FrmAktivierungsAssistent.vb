@@ -36,11 +36,11 @@ Partial Public Class FrmAktivierungsAssistent
         ' Only direct children of the form are visited. Pages nested inside a group box or panel
         ' are not moved or resized.
         For Each Ctrl As Control In Me.Controls
-            If TypeOf Ctrl Is Global.AssistentBase Then
+            If TypeOf Ctrl Is AssistentBase Then
                 ' Every wizard page gets the same position and size, so all pages lie on top of
                 ' each other in one area. The page that is visible is the one shown.
-                CType(Ctrl, Global.AssistentBase).Location = New System.Drawing.Point(8, 20)
-                CType(Ctrl, Global.AssistentBase).Size = New Size(430, 190)
+                CType(Ctrl, AssistentBase).Location = New System.Drawing.Point(8, 20)
+                CType(Ctrl, AssistentBase).Size = New Size(430, 190)
             End If
         Next
 

@@ -20,9 +20,9 @@ Partial Public Class FrmAktivierungsAssistent
     Private Sub NavigationNext(ByVal e As EventArgs)
 
         If TypeOf Me.m_CurrentAssistentBase Is AssistentLizenzGueltig Then
-            If DirectCast(Me.m_CurrentAssistentBase, AssistentLizenzGueltig).rbBeenden.Checked = True Then
+            If DirectCast(Me.m_CurrentAssistentBase, AssistentLizenzGueltig).radioLizenzWeiterNutzen.Checked = True Then
                 Call Me.Beenden(Me, e)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentLizenzGueltig).rbLizenzPruefen.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentLizenzGueltig).radioLizenzPruefen.Checked = True Then
                 ' The connection page and the wait page are shared by check, activate and
                 ' deactivate. The kind of activity and the follow-up page must be set before
                 ' Navigation, or the previous run's values stay in place.
@@ -34,34 +34,34 @@ Partial Public Class FrmAktivierungsAssistent
             End If
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentTestzeitraum Then
-            If DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).rbAktivieren.Checked = True Then
+            If DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).radioStartFrmAktivierung.Checked = True Then
                 ' Choosing to activate from the trial page restarts at the start page.
                 Call Me.Navigation(Me.AssistentStart1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).rbTestversionFortsetzen.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).radioWeiterTesten.Checked = True Then
                 Call Me.TestversionStarten(Me, e)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).rbBeenden.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentTestzeitraum).radioKaufen.Checked = True Then
                 Call Me.Beenden(Me, e)
             End If
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentStart Then
-            If DirectCast(Me.m_CurrentAssistentBase, AssistentStart).rbOnlineAktivierung.Checked = True Then
+            If DirectCast(Me.m_CurrentAssistentBase, AssistentStart).radioOnlineAktivierung.Checked = True Then
                 ' The follow-up must be set here, because the serial-number page may still hold an
                 ' e-mail or fax target from an earlier path.
                 Me.AssistentEingabeSeriennummer1.NextAssistentBase = Me.AssistentErgebnisOnlineAktivierung1
                 Call Me.Navigation(Me.AssistentEingabeSeriennummer1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).rbLizenzAnfordern.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).radioAktivierungscodeAnfordern.Checked = True Then
                 Call Me.Navigation(Me.AssistentAuswahlAnforderungsMethode1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).rbLizenzEinspielen.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).radioAktivierungscodeEintragen.Checked = True Then
                 Call Me.Navigation(Me.AssistentOfflineAktivierung1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).rbTestversion.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentStart).radioKeineSeriennummer.Checked = True Then
                 Call Me.TestversionStarten(Me, e)
             End If
 
@@ -90,7 +90,7 @@ Partial Public Class FrmAktivierungsAssistent
             ' trial page.
             Call Me.SeriennummerAusgeben(Me, e,
                                          DirectCast(Me.m_CurrentAssistentBase, AssistentAusgabeSeriennummer).tbSeriennummer.Text,
-                                         DirectCast(Me.m_CurrentAssistentBase, AssistentAusgabeSeriennummer).tbProdukt.Text)
+                                         DirectCast(Me.m_CurrentAssistentBase, AssistentAusgabeSeriennummer).cbSeriennummerSpeichern.Checked)
             Call Me.Navigation(Me.AssistentTestzeitraum1, True, "", AssistentBase.enumHeadlineStatus.Neutral)
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentErgebnisOnlineDeaktivierung Then
@@ -114,19 +114,19 @@ Partial Public Class FrmAktivierungsAssistent
                           AssistentBase.enumHeadlineStatus.Positiv)
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentAuswahlAnforderungsMethode Then
-            If DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).rbEmail.Checked = True Then
+            If DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).radioAnforderungPerEmail.Checked = True Then
                 ' The serial number is entered first. The method-specific page follows from the
                 ' NextAssistentBase set here.
                 Me.AssistentEingabeSeriennummer1.NextAssistentBase = Me.AssistentAnforderungPerEmail1
                 Call Me.Navigation(Me.AssistentEingabeSeriennummer1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).rbFax.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).radioAnforderungPerFax.Checked = True Then
                 Me.AssistentEingabeSeriennummer1.NextAssistentBase = Me.AssistentAnforderungPerFax1
                 Call Me.Navigation(Me.AssistentEingabeSeriennummer1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)
-            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).rbTelefon.Checked = True Then
+            ElseIf DirectCast(Me.m_CurrentAssistentBase, AssistentAuswahlAnforderungsMethode).radioAnforderungPerTelefon.Checked = True Then
                 ' The phone path skips serial entry and goes straight to the phone page.
                 Call Me.Navigation(Me.AssistentAnforderungPerTelefon1, True,
                                    Me.m_funcGetText(""),
@@ -138,8 +138,8 @@ Partial Public Class FrmAktivierungsAssistent
             Call Me.Navigation(Me.AssistentAnforderungErfolgreich1, True, "", AssistentBase.enumHeadlineStatus.Neutral)
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentAnforderungPerFax Then
-            Call Me.AnforderungPerFaxSenden(Me, e, Me.m_Seriennummer,
-                                            DirectCast(Me.m_CurrentAssistentBase, AssistentAnforderungPerFax).tbFaxnummer.Text)
+            Call Me.AnforderungPerFaxSenden(Me, e, DirectCast(Me.m_CurrentAssistentBase, AssistentAnforderungPerFax).tbSpeicherort.Text,
+                                            DirectCast(Me.m_CurrentAssistentBase, AssistentAnforderungPerFax).cbFaxVorlageAnzeigen.Checked)
             Call Me.Navigation(Me.AssistentAnforderungErfolgreich1, True, "", AssistentBase.enumHeadlineStatus.Neutral)
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentAnforderungPerTelefon Then
@@ -151,15 +151,14 @@ Partial Public Class FrmAktivierungsAssistent
 
         ElseIf TypeOf Me.m_CurrentAssistentBase Is AssistentOfflineAktivierung OrElse
                TypeOf Me.m_CurrentAssistentBase Is AssistentOfflineAktivierungPerTelefon Then
-            ' Activation and the certificate copy both run before IstLizenzGueltig decides whether
-            ' the valid or the invalid page follows.
+            ' Activation runs before isLicenseValid decides whether the valid or the invalid page
+            ' follows.
             Call Me.StarteOfflineAktivierung(Me, e)
-            Call Me.SetConfiguration_Zertifikat_Kopieren()
-            If Me.IstLizenzGueltig() Then
+            If Me.isLicenseValid() Then
                 Call MeldungErfolg(Me.labHinweise.Text)
                 ' Preselects Beenden so that the next Next on this page takes the close branch at
                 ' the top of this method.
-                Me.AssistentLizenzGueltig1.rbBeenden.Checked = True
+                Me.AssistentLizenzGueltig1.radioLizenzWeiterNutzen.Checked = True
                 Call Me.Navigation(Me.AssistentLizenzGueltig1, True,
                                    Me.m_funcGetText(""),
                               AssistentBase.enumHeadlineStatus.Positiv)

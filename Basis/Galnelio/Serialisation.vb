@@ -1,0 +1,74 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Security.Cryptography
+
+Namespace Galnelio
+
+    ''' <summary>
+    ''' Speichert Dateien komprimiert und mit dem Schlüssel des Programms verschlüsselt und liest sie wieder.
+    ''' </summary>
+    Public Class Serialisation
+
+        Private m_Key As Byte()
+        Private m_IV As Byte()
+        Private m_Algorithmus As SymmetricAlgorithm
+        Private m_Puffergroesse As Integer
+        Private m_Encoding As System.Text.Encoding
+
+        Public Shared Function create(ByVal p_Key As Byte(), ByVal p_IV As Byte(), ByVal p_Algorithmus As SymmetricAlgorithm,
+                                      ByVal p_Puffergroesse As Integer, ByVal p_Encoding As System.Text.Encoding) As Serialisation
+            Dim l_ser As New Serialisation()
+            l_ser.m_Key = p_Key
+            l_ser.m_IV = p_IV
+            l_ser.m_Algorithmus = p_Algorithmus
+            l_ser.m_Puffergroesse = p_Puffergroesse
+            l_ser.m_Encoding = p_Encoding
+            Return l_ser
+        End Function
+
+        ''' <summary>
+        ''' Liest die Textdatei p_Quelle, komprimiert sie, verschlüsselt sie und schreibt sie nach p_Ziel.
+        ''' </summary>
+        Public Sub saveEncryptCompressFile(ByVal p_Quelle As String, ByVal p_Ziel As String, ByVal p_Encoding As System.Text.Encoding)
+            Dim l_Bytes As Byte() = p_Encoding.GetBytes(File.ReadAllText(p_Quelle, p_Encoding))
+            Using l_Datei As New FileStream(p_Ziel, FileMode.Create, FileAccess.Write)
+                Using l_Crypto As New CryptoStream(l_Datei, m_Algorithmus.CreateEncryptor(m_Key, m_IV), CryptoStreamMode.Write)
+                    Using l_Zip As New GZipStream(l_Crypto, CompressionMode.Compress)
+                        l_Zip.Write(l_Bytes, 0, l_Bytes.Length)
+                    End Using
+                End Using
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Entschlüsselt und entpackt die Datei p_Datei und gibt ihren Text als StreamReader zurück.
+        ''' </summary>
+        Public Function getDecryptedDecompressedFile(ByVal p_Datei As String, ByVal p_Encoding As System.Text.Encoding) As StreamReader
+            Dim l_Inhalt As New MemoryStream()
+            Using l_Datei As New FileStream(p_Datei, FileMode.Open, FileAccess.Read)
+                Using l_Crypto As New CryptoStream(l_Datei, m_Algorithmus.CreateDecryptor(m_Key, m_IV), CryptoStreamMode.Read)
+                    Using l_Zip As New GZipStream(l_Crypto, CompressionMode.Decompress)
+                        l_Zip.CopyTo(l_Inhalt, Math.Max(m_Puffergroesse, 1))
+                    End Using
+                End Using
+            End Using
+            l_Inhalt.Position = 0
+            Return New StreamReader(l_Inhalt, p_Encoding)
+        End Function
+
+        ''' <summary>
+        ''' XML-Serialisierung von Objekten.
+        ''' </summary>
+        Public Class Serialisierung
+
+            Public Shared Function LadeXml(Of T)(ByVal p_Dateiname As String) As T
+                Using l_Reader As New StreamReader(p_Dateiname)
+                    Return CType(New Xml.Serialization.XmlSerializer(GetType(T)).Deserialize(l_Reader), T)
+                End Using
+            End Function
+
+        End Class
+
+    End Class
+
+End Namespace
