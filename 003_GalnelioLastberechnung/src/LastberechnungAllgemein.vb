@@ -108,6 +108,30 @@ Public Class LastberechnungAllgemein
 		End Get
 	End Property
 
+	''' <summary>Summe aus Schneelast und Windlast im Bezug auf die Dachfläche in kN/m^2</summary>
+	Public ReadOnly Property Gesamtlast_kN_m2() As Decimal
+		Get
+			Return m_SchneelastWert_kN_pro_m2 + m_WindlastWert_kN_pro_m2
+		End Get
+	End Property
+
+	''' <summary>Das Ergebnis der Lastberechnung als Text: Norm, Schneelast und Windlast in kN/m^2</summary>
+	Public ReadOnly Property Ergebnistext() As String
+		Get
+			Return "Norm: " & m_Norm & ", Schneelast: " & CStr(Math.Round(m_SchneelastWert_kN_pro_m2, 2)) & " kN/m^2, Windlast: " & CStr(Math.Round(m_WindlastWert_kN_pro_m2, 2)) & " kN/m^2"
+		End Get
+	End Property
+
+	''' <summary>Die Schneelast im Bezug auf die Dachfläche in kN/m^2</summary>
+	Public Function berechneSchneelast() As Decimal
+		Return m_SchneelastWert_kN_pro_m2
+	End Function
+
+	''' <summary>Die Windlast im Bezug auf die Dachfläche in kN/m^2</summary>
+	Public Function berechneWindlast() As Decimal
+		Return m_WindlastWert_kN_pro_m2
+	End Function
+
 
 	'Speziell für die Berechnung in Deutschland DE:
 	Friend ReadOnly Property Standort() As Standort
@@ -173,7 +197,7 @@ Public Class LastberechnungAllgemein
 		If p_objA Is Nothing OrElse p_objB Is Nothing Then Return False
 
 		If p_objA.FormFaktor <> p_objB.FormFaktor Then Return False
-		If p_objA.SchneeLast <> p_objB.SchneeLast Then Return False
+		If Global.Galnelio.Lastberechnung.SchneeLast.op_Inequality(p_objA.SchneeLast, p_objB.SchneeLast) Then Return False
 		If p_objA.Windlast <> p_objB.Windlast Then Return False
 		If p_objA.m_Norm <> p_objB.m_Norm Then Return False
 		If Not Object.Equals(p_objA.m_Dach, p_objB.m_Dach) Then Return False

@@ -1,7 +1,7 @@
 Namespace BE
  
 Friend Class Schneelast
-    Inherits Global.SchneeLast
+    Inherits Global.Galnelio.Lastberechnung.SchneeLast
  
 #Region "Konstruktor"
     Sub New()

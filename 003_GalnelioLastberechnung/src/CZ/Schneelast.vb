@@ -10,7 +10,7 @@ Namespace CZ
 
 Friend Class Schneelast
 
-    Inherits SchneeLast
+    Inherits Galnelio.Lastberechnung.SchneeLast
 
 #Region "Konstruktor"
 

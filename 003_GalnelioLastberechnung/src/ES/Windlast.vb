@@ -15,6 +15,25 @@ Namespace ES
         ''' </summary>
         Private windzonenwerte
 
+        Public Sub New()
+            MyBase.New()
+            setzeTabellen()
+        End Sub
+
+        Public Sub New(ByVal p_Standort As Galnelio.[Interface].Statik.IStandort, ByVal p_Dach As Galnelio.[Interface].Statik.IDach, ByVal p_IstVereinfachteBerechnungDeutschland As Boolean)
+            MyBase.New(p_Standort, p_Dach, p_IstVereinfachteBerechnungDeutschland)
+            setzeTabellen()
+        End Sub
+
+        ''' <summary>
+        ''' z0 und zmin je Geländekategorie 0 bis IV, Basiswindgeschwindigkeit je Windzone A bis C.
+        ''' </summary>
+        Private Sub setzeTabellen()
+            z0 = New Decimal() {0.003D, 0.01D, 0.05D, 0.3D, 1D}
+            zmin = New Decimal() {1D, 1D, 2D, 5D, 10D}
+            windzonenwerte = New Decimal() {26D, 27D, 29D}
+        End Sub
+
         ''' <summary>
         ''' Berechnet den Böengeschwindigkeitsdruck
         ''' </summary>

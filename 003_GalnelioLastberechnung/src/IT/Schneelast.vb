@@ -4,6 +4,14 @@ Namespace IT
     Friend Class Schneelast
         Inherits Galnelio.Lastberechnung.SchneeLast
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Standort As Galnelio.[Interface].Statik.IStandort, ByVal p_FormFaktorWert As Decimal)
+            MyBase.New(p_Standort, p_FormFaktorWert)
+        End Sub
+
         ''' <summary>
         ''' This matches the highest index of alleLasten, which holds three zones, 0 to 2.
         ''' </summary>

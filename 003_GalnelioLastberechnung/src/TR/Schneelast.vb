@@ -2,7 +2,15 @@ Namespace TR
     Friend Class Schneelast
         Inherits Lastberechnung.SchneeLast
 
-        Private c_HNN_Stufen_m As Integer()
+        Private c_HNN_Stufen_m As Integer() = New Integer() {0, 200, 300, 400, 500, 600, 700, 800, 900, 1000}
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Standort As Galnelio.[Interface].Statik.IStandort, ByVal p_FormFaktorWert As Decimal)
+            MyBase.New(p_Standort, p_FormFaktorWert)
+        End Sub
         ''' <summary>
         ''' Rows follow the altitude steps in c_HNN_Stufen_m and columns are the snow zones, so zone
         ''' indexes run from 0 to 3.
