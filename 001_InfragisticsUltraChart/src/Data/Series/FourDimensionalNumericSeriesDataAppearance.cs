@@ -1,6 +1,5 @@
 using System.Drawing.Text;
 using Infragistics.UltraChart.Core;
-using Infragistics.UltraChart.Shared.Events;
 using Infragistics.UltraChart.Core.Primitives;
 using Infragistics.UltraChart.Core.Util;
 using Infragistics.UltraChart.Core.Layout;
