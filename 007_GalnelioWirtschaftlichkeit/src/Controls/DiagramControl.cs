@@ -2,10 +2,7 @@ using System;
 using System.Drawing;
 using System.ComponentModel;
 using System.Windows.Forms;
-using Galnelio.Practices.Contracts;
-using Galnelio.Practices.Extensions;
 using Galnelio.Helper;
-using Galnelio.Contracts.AssistanceFunction;
 
 using Galnelio.Wirtschaftlichkeit.Data;
 using Galnelio.Wirtschaftlichkeit.Diagram;

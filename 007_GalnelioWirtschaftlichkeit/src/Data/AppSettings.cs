@@ -1,7 +1,6 @@
 using System;
 using System.Text;
 using System.Xml;
-using Galnelio.Practices;
 using System.Reflection;
 using System.IO;
 using Galnelio.Helper;

@@ -3,7 +3,6 @@ using System.Text;
 using System.Xml;
 using System.Collections;
 using System.Windows.Forms;
-using Galnelio.Wirtschaftlichkeit.Contracts;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

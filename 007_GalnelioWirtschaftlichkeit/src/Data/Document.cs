@@ -21,6 +21,14 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 
         #endregion
 
+        /// <summary>
+        /// Ein neues Dokument ohne Steuerelemente
+        /// </summary>
+        protected Document()
+        {
+            controls = new ArrayList();
+        }
+
         #region Abstrakte Methoden (vom Dokumententyp abhängig)
 
         /// <summary>
@@ -93,6 +101,14 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 			// This short-circuits, so nothing is refreshed while locked and false is returned.
 			return lockRefresh == false && RefreshControls (data);
 		}
+
+        /// <summary>
+        /// Meldet eine Änderung des Dokuments selbst
+        /// </summary>
+        public bool DocumentChanged()
+        {
+            return DocumentChanged(this);
+        }
 
         /// <summary>
         /// Steuerelement dem Dokument anfügen

@@ -1,8 +1,6 @@
 using System.Xml;
 using System.Windows.Forms;
 using System.Collections;
-using Galnelio.Practices;
-using Galnelio.Contracts;
 using Galnelio.Wirtschaftlichkeit.Properties;
 
 namespace Galnelio.Wirtschaftlichkeit.Data

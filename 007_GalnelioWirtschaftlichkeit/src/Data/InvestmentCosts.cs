@@ -1,7 +1,6 @@
 using System;
 using System.Xml;
 
-using Galnelio.Wirtschaftlichkeit.Interfaces;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

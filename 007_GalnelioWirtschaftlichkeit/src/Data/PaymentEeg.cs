@@ -8,9 +8,7 @@ using System.IO;
 using Galnelio.Wirtschaftlichkeit.services;
 using System.Xml.Serialization;
 using Galnelio.Wirtschaftlichkeit.datacontracts;
-using Galnelio.Wirtschaftlichkeit.datacontracts.serializationbinder;
 using Galnelio.Wirtschaftlichkeit.enums;
-using Galnelio.Contracts.models;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

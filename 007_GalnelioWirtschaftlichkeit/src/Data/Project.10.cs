@@ -2,13 +2,12 @@ using System;
 using System.Linq;
 using System.IO;
 using Galnelio;
-using Galnelio.Contracts;
 using Galnelio.Helper;
 using Galnelio.Wirtschaftlichkeit.models;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
-    public partial class Project : Galnelio.Practices.Document
+    public partial class Project : Document
     {
         #region Anteil der Entnahme der gesamten Produktion in returned year
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]

@@ -1,7 +1,6 @@
 using System;
 using System.Windows.Forms;
 using System.Xml.Serialization;
-using Galnelio.Helper.Classes.ETL;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

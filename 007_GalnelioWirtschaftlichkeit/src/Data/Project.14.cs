@@ -3,8 +3,6 @@ using System.Collections;
 using System.Windows.Forms;
 using System.Xml;
 
-using Galnelio.Practices;
-using Galnelio.Helper.Tax;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

@@ -2,15 +2,12 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Text;
 using System.Windows.Forms;
-using Galnelio.Helpers;
-using Galnelio.Practices.Common;
-using Galnelio.Wirtschaftlichkeit.Forms;
 using System.Xml;
 using Galnelio.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
-    public partial class Project : Galnelio.Contracts.Document
+    public partial class Project : Document
     {
         /// <summary>
         /// Element names written here must match the names Read checks for, or a saved project can

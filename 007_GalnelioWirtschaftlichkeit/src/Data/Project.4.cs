@@ -1,9 +1,5 @@
 using System;
 using Galnelio.Wirtschaftlichkeit.Helper;
-using Galnelio.Wirtschaftlichkeit.UX.Common;
-using Galnelio.Wirtschaftlichkeit.MVP;
-using Galnelio.Wirtschaftlichkeit.Business.Reports;
-using Galnelio.Wirtschaftlichkeit.Data.State;
 namespace Galnelio.Wirtschaftlichkeit.Data {
 	/// <summary>
 	/// Abstracts the Wirtschaftlichkeitsberechnung as an entity...

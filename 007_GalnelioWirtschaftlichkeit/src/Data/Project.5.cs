@@ -1,4 +1,3 @@
-using Galnelio.Contracts;
 using Galnelio.Helper;
 using Galnelio.Wirtschaftlichkeit.Data;
 

@@ -3,8 +3,6 @@
 using System;
 using System.Windows.Forms;
 using Galnelio.Helper;
-using Galnelio.Wirtschaftlichkeit.Enumerations;
-using Galnelio.Wirtschaftlichkeit.Tools;
 
 #endregion
 

@@ -2,9 +2,6 @@
 
 using System;
 using System.IO;
-using Galnelio.Wirtschaftlichkeit.Locale;
-using Galnelio.Wirtschaftlichkeit.Guide.Helper;
-using Galnelio.Wirtschaftlichkeit.Resources;
 using System.Xml;
 using System.Text;
 using System.Windows.Forms;
@@ -14,7 +11,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// <summary>
 	/// Project
 	/// </summary>
-	public partial class Project : Galnelio.Practices.Document
+	public partial class Project : Document
 	{
 		public const decimal CO2Faktor = 0.0008m; 
 
@@ -249,7 +246,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 				if(installation == null)
 					return (int)Math.Ceiling(Duration());
 
-				if(installation.DurationType == Practices.DurationType.EegDuration)
+				if(installation.DurationType == DurationType.EegDuration)
 					return (int)Math.Ceiling(Duration());
 
 				if(installation.AlternateReportingPeriod == 1) // 30 Jahre
@@ -273,7 +270,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 		/// What to do, if the document has been changed
 		/// </summary>
 		/// <param name="data">information about the change</param>
-		public override bool DocumentChanged( Practices.DocumentService.DocData data ) 
+		public override bool DocumentChanged( DocData data ) 
 		// This method resets the cached calculation results
 		{
 			// Clearing the cached result arrays forces every report to recalculate from the

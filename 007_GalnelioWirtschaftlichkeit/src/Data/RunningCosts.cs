@@ -3,7 +3,6 @@ using System.Collections;
 using System.Windows.Forms;
 using System.Xml;
 using Galnelio.Helper;
-using Galnelio.OpenEvent;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

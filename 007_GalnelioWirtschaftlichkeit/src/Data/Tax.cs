@@ -2,7 +2,6 @@ using System;
 using System.Xml;
 using System.Collections;
 using Galnelio.Helper;
-using Galnelio.Helper.Tools;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {

@@ -1,5 +1,4 @@
 using System.Text;
-using Galnelio.Practices.Diagram;
 
 namespace Galnelio.Wirtschaftlichkeit.Diagram
 {

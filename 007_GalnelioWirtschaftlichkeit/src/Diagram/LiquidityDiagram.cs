@@ -1,6 +1,5 @@
 using System.Text;
 using Galnelio.Wirtschaftlichkeit.Data;
-using Galnelio.Diagram;
 using Galnelio.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Diagram

@@ -1,5 +1,4 @@
 using System;
-using Galnelio.Wirtschaftlichkeit.Interface;
 using Galnelio.Wirtschaftlichkeit.Helper;
 using System.Xml;
 using System.Linq;

@@ -5,9 +5,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 	using System.Xml.Serialization;
 	
 	using Galnelio.Wirtschaftlichkeit;
-	using Galnelio.Wirtschaftlichkeit.Contracts;
 	using Galnelio.Wirtschaftlichkeit.Helper;
-	using Galnelio.Wirtschaftlichkeit.Language;
 	using Galnelio.Wirtschaftlichkeit.Konverter;
 	
 	public class Investitionskosten

@@ -4,7 +4,6 @@ using System.Xml;
 using Galnelio.Wirtschaftlichkeit.Data;
 using Galnelio.Wirtschaftlichkeit.Helper;
 using Galnelio.Wirtschaftlichkeit.Konverter.Typ;
-using Galnelio.Wirtschaftlichkeit.Konverter.Register;
 using evDataCustomerType = Galnelio.Wirtschaftlichkeit.Data.CustomerType;
 using evDataDepreciationType = Galnelio.Wirtschaftlichkeit.Data.DepreciationType;
 

@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 
-using Galnelio.Contracts;
 using Galnelio.Wirtschaftlichkeit.Data;
 
 namespace Galnelio.Wirtschaftlichkeit.Overview

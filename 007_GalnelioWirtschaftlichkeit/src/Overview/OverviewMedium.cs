@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Text;
 
 using Galnelio.Wirtschaftlichkeit.Data;
-using Galnelio.Wirtschaftlichkeit.Languages;
 using Galnelio.Wirtschaftlichkeit.Helper;
 using Galnelio.Wirtschaftlichkeit.Controls;
 

@@ -3,7 +3,6 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
-using Galnelio.Practices.Globalization;
 using Galnelio.Wirtschaftlichkeit.Controls;
 
 namespace Galnelio.Wirtschaftlichkeit.Overview

@@ -1,6 +1,5 @@
 using System;
 using System.Text;
-using Galnelio.Wirtschaftlichkeit.Calc;
 using Galnelio.Wirtschaftlichkeit.Data;
 using Galnelio.Wirtschaftlichkeit;
 

@@ -1,6 +1,5 @@
 using System;
 using System.Drawing;
-using Galnelio.Wirtschaftlichkeit.Contracts;
 
 namespace Galnelio.Wirtschaftlichkeit.Table
 {

@@ -1,15 +1,6 @@
 using System;
 using System.Text;
 using System.Windows.Forms;
-using Galnelio.Wirtschaftlichkeit.Factory;
-using Galnelio.Contracts.ProjectManagement.Data;
-using Galnelio.Practices.Security.Authentication;
-using Galnelio.Wirtschaftlichkeit.Serializer;
-using Galnelio.Contracts.ProjectManagement;
-using Galnelio.Win32;
-using Galnelio.Practices.Presentation.Resources;
-using Galnelio.Practices.Security;
-using Galnelio.Wirtschaftlichkeit.Rights;
 using Galnelio.Wirtschaftlichkeit.Data;
 
 namespace Galnelio.Wirtschaftlichkeit.Table

@@ -1,6 +1,5 @@
 using System;
 using System.Drawing;
-using Galnelio.DirectAccessTable;
 
 namespace Galnelio.Wirtschaftlichkeit.Table
 {

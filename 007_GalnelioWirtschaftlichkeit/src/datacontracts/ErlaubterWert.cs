@@ -1,6 +1,4 @@
 using Galnelio.Wirtschaftlichkeit.models;
-using Galnelio.Contracts.models;
-using Galnelio.Contracts.datacontracts;
 
 namespace Galnelio.Wirtschaftlichkeit.datacontracts
 {

@@ -7,7 +7,6 @@ using Galnelio.Wirtschaftlichkeit.adapter;
 using Galnelio.Wirtschaftlichkeit.datacontracts;
 using Galnelio.Wirtschaftlichkeit.enums;
 using Galnelio.Wirtschaftlichkeit.models;
-using Galnelio.Practices;
 
 namespace Galnelio.Wirtschaftlichkeit.services
 {

@@ -4,10 +4,10 @@ using Galnelio.Wirtschaftlichkeit.Konverter;
 using Galnelio.Wirtschaftlichkeit.datacontracts;
 using Galnelio.Wirtschaftlichkeit.enums;
 using Galnelio.Wirtschaftlichkeit.models;
-using Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ;
 
 namespace Galnelio.Wirtschaftlichkeit.services
 {
+   using Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ;
    public class KreditService
    {
       /// <summary>

@@ -1,0 +1,29 @@
+using System.Collections;
+
+namespace Galnelio.Wirtschaftlichkeit
+{
+    public partial class StringTable
+    {
+        // The built-in tables hold no entries of their own, so a key without a registered
+        // callback is shown as it is.
+        private void InitTableDE(int index)
+        {
+            strings[index] = new Hashtable();
+        }
+
+        private void InitTableEN(int index)
+        {
+            strings[index] = new Hashtable();
+        }
+
+        private void InitTableFR(int index)
+        {
+            strings[index] = new Hashtable();
+        }
+
+        private void InitTableIT(int index)
+        {
+            strings[index] = new Hashtable();
+        }
+    }
+}
