@@ -1,5 +1,4 @@
 Imports Calnovia.Globals
-Imports Calnovia.Globals.AuflastData
 
 ''' <summary>
 ''' Every routine in this module works on ArrayModule, which none of them receives as a
@@ -1769,7 +1768,7 @@ Module Funktionen_Auflast
                 Else
                     ' If both row offsets were -9999, this gives GetUpperBound(0) + 9999,
                     ' which fails IsValidModul below, so the entry is dropped.
-                    idxReihe = ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMax
+                    idxReihe = AuflastData.ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMax
                 End If
 
                 ' Whichever end the column offset counts from, the other end is computed as
@@ -1782,9 +1781,9 @@ Module Funktionen_Auflast
                     ' well, so checking only idxSpalte below is enough. On a grid with an odd
                     ' number of columns, the middle column is its own mirror and is simply
                     ' written twice.
-                    idxSpalteGegenueber = ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMin
+                    idxSpalteGegenueber = AuflastData.ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMin
                 Else
-                    idxSpalte = ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMax
+                    idxSpalte = AuflastData.ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMax
                     idxSpalteGegenueber = .OffsetVonSpaltenindexMax
                 End If
 
@@ -1798,20 +1797,20 @@ Module Funktionen_Auflast
                 ' repeated or conflicting entries independent of their order. The result also
                 ' depends on the Farbe each module held before the call, so a module already
                 ' at the lowest value is never changed by a preset.
-                neueFarbe = CType(Math.Min(CInt(ArrayModule(idxReihe, idxSpalte).Farbe), CInt(.Farbe)), enumColorsBelegung)
+                neueFarbe = CType(Math.Min(CInt(AuflastData.ArrayModule(idxReihe, idxSpalte).Farbe), CInt(.Farbe)), enumColorsBelegung)
 
                 ' The mirror cell receives the value computed from the primary cell only. Its
                 ' own previous Farbe is not part of the minimum. Each write sets both cells,
                 ' so after the loop every touched module holds the same Farbe as its column
                 ' mirror in the same row.
-                ArrayModule(idxReihe, idxSpalte).Farbe = neueFarbe
-                ArrayModule(idxReihe, idxSpalteGegenueber).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalte).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalteGegenueber).Farbe = neueFarbe
 
                 ' Anzeigefarbe is overwritten together with Farbe. Any display colour set
                 ' earlier on these modules, such as Schwarz from SetColors_InaktiveModule, is
                 ' replaced. Marking inactive modules therefore has to happen after this call.
-                ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = neueFarbe
-                ArrayModule(idxReihe, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
 
             End With
         Next fm
@@ -1844,17 +1843,17 @@ Module Funktionen_Auflast
                     ' The mirrored row stays inside the grid whenever idxReihe does, so the
                     ' single IsValidModul call below also covers idxReiheGegenueber and
                     ' idxSpalteGegenueber.
-                    idxReiheGegenueber = ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMin
+                    idxReiheGegenueber = AuflastData.ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMin
                 Else
-                    idxReihe = ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMax
+                    idxReihe = AuflastData.ArrayModule.GetUpperBound(0) - .OffsetVonReihenindexMax
                     idxReiheGegenueber = .OffsetVonReihenindexMax
                 End If
 
                 If (.OffsetVonSpaltenindexMin <> -9999) Then
                     idxSpalte = .OffsetVonSpaltenindexMin
-                    idxSpalteGegenueber = ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMin
+                    idxSpalteGegenueber = AuflastData.ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMin
                 Else
-                    idxSpalte = ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMax
+                    idxSpalte = AuflastData.ArrayModule.GetUpperBound(1) - .OffsetVonSpaltenindexMax
                     idxSpalteGegenueber = .OffsetVonSpaltenindexMax
                 End If
 
@@ -1865,10 +1864,10 @@ Module Funktionen_Auflast
                 ' Unlike the nurNordwinde routine, all four current values go into the
                 ' comparison. A low value already held by any one of the mirrored modules is
                 ' therefore spread to the other three.
-                arrFarben(0) = ArrayModule(idxReihe, idxSpalte).Farbe
-                arrFarben(1) = ArrayModule(idxReihe, idxSpalteGegenueber).Farbe
-                arrFarben(2) = ArrayModule(idxReiheGegenueber, idxSpalte).Farbe
-                arrFarben(3) = ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Farbe
+                arrFarben(0) = AuflastData.ArrayModule(idxReihe, idxSpalte).Farbe
+                arrFarben(1) = AuflastData.ArrayModule(idxReihe, idxSpalteGegenueber).Farbe
+                arrFarben(2) = AuflastData.ArrayModule(idxReiheGegenueber, idxSpalte).Farbe
+                arrFarben(3) = AuflastData.ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Farbe
                 arrFarben(4) = .Farbe
 
                 ' The five integers are reduced to one by Statik.GetMinInteger and converted
@@ -1878,17 +1877,17 @@ Module Funktionen_Auflast
                 ' After this block all four mirrored modules hold the same Farbe. On an
                 ' odd-sized grid the middle row or column maps onto itself, and the same cell
                 ' is written more than once with the same value.
-                ArrayModule(idxReihe, idxSpalte).Farbe = neueFarbe
-                ArrayModule(idxReihe, idxSpalteGegenueber).Farbe = neueFarbe
-                ArrayModule(idxReiheGegenueber, idxSpalte).Farbe = neueFarbe
-                ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalte).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalteGegenueber).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReiheGegenueber, idxSpalte).Farbe = neueFarbe
+                AuflastData.ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Farbe = neueFarbe
 
                 ' As in the nurNordwinde routine, these writes replace any earlier display
                 ' colour on the four modules.
-                ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = neueFarbe
-                ArrayModule(idxReihe, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
-                ArrayModule(idxReiheGegenueber, idxSpalte).Anzeigefarbe = neueFarbe
-                ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReihe, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReiheGegenueber, idxSpalte).Anzeigefarbe = neueFarbe
+                AuflastData.ArrayModule(idxReiheGegenueber, idxSpalteGegenueber).Anzeigefarbe = neueFarbe
 
 
             End With
@@ -1906,7 +1905,7 @@ Module Funktionen_Auflast
         Select Case par_idxReihe
             Case Is < 0
                 Return False
-            Case Is > ArrayModule.GetUpperBound(0)
+            Case Is > AuflastData.ArrayModule.GetUpperBound(0)
                 Return False
         End Select
 
@@ -1915,7 +1914,7 @@ Module Funktionen_Auflast
         Select Case par_idxSpalte
             Case Is < 0
                 Return False
-            Case Is > ArrayModule.GetUpperBound(1)
+            Case Is > AuflastData.ArrayModule.GetUpperBound(1)
                 Return False
         End Select
 
@@ -1939,12 +1938,12 @@ Module Funktionen_Auflast
         Dim arrModule(,) As Solarmodul_Belegungsplan
         ' arrModule is read only for its bounds. Every read and write below goes through
         ' ArrayModule.
-        arrModule = ArrayModule
+        arrModule = AuflastData.ArrayModule
 
         ' There is no Case Else. For an unlisted key all three values stay 0, the row pass
         ' copies row 0 into every row, and the column pass then copies column 0 into every
         ' column. The whole grid then takes the Farbe and Anzeigefarbe of module (0, 0).
-        Select Case SchluesselFarbgebung
+        Select Case AuflastData.SchluesselFarbgebung
 
             Case enumSchluesselFarbgebung.ohneWindsafe_ab10Grad_AttikaKleiner50cm
                 ' Example with GetUpperBound(0) = 20 and GetUpperBound(1) = 30. Rows 7 to 18
@@ -2054,11 +2053,11 @@ Module Funktionen_Auflast
                 ' Only rows after the reference row and before the last offsetSpalteWest rows
                 ' are written. The reference row itself and everything above it keep their
                 ' transferred colours.
-                ArrayModule(idxReiheWest, idxSpalteWest).Farbe = ArrayModule(idxVergleichszeileWest, idxSpalteWest).Farbe
+                AuflastData.ArrayModule(idxReiheWest, idxSpalteWest).Farbe = AuflastData.ArrayModule(idxVergleichszeileWest, idxSpalteWest).Farbe
                 ' Anzeigefarbe is set from the Farbe just written. Display colours set earlier
                 ' on these modules, such as Schwarz for inactive modules, are replaced, so
                 ' inactive modules must be marked after this routine.
-                ArrayModule(idxReiheWest, idxSpalteWest).Anzeigefarbe = ArrayModule(idxReiheWest, idxSpalteWest).Farbe
+                AuflastData.ArrayModule(idxReiheWest, idxSpalteWest).Anzeigefarbe = AuflastData.ArrayModule(idxReiheWest, idxSpalteWest).Farbe
             Next idxSpalteWest
         Next idxReiheWest
 
@@ -2074,9 +2073,9 @@ Module Funktionen_Auflast
                 ' already holds the reference row's value. The middle block therefore ends up
                 ' uniform in the colour of the module where the reference row and reference
                 ' column cross.
-                ArrayModule(idxReiheNord, idxSpalteNord).Farbe = ArrayModule(idxReiheNord, idxVergleichsspalteNord).Farbe
+                AuflastData.ArrayModule(idxReiheNord, idxSpalteNord).Farbe = AuflastData.ArrayModule(idxReiheNord, idxVergleichsspalteNord).Farbe
                 ' As in the row pass, the display colour follows the freshly written Farbe.
-                ArrayModule(idxReiheNord, idxSpalteNord).Anzeigefarbe = ArrayModule(idxReiheNord, idxSpalteNord).Farbe
+                AuflastData.ArrayModule(idxReiheNord, idxSpalteNord).Anzeigefarbe = AuflastData.ArrayModule(idxReiheNord, idxSpalteNord).Farbe
             Next idxReiheNord
         Next idxSpalteNord
 
@@ -2101,7 +2100,7 @@ Module Funktionen_Auflast
 
         ' A name listed twice is processed twice with the same result. An empty list changes
         ' nothing.
-        For Each strInaktiv As String In lstAusgeschlosseneModule
+        For Each strInaktiv As String In AuflastData.lstAusgeschlosseneModule
 
             ' A malformed name throws inside GetReihenUndSpaltenIndex before any range check.
             ' That ends the loop, and later names are not processed.
@@ -2114,11 +2113,11 @@ Module Funktionen_Auflast
 
             ' Status is set before the neighbourhood loop, because that loop also refreshes
             ' this module. Any refresh that reads Status therefore already sees inaktiv.
-            ArrayModule(idxReihe, idxSpalte).Status = enumModulstatus.inaktiv
+            AuflastData.ArrayModule(idxReihe, idxSpalte).Status = enumModulstatus.inaktiv
             ' Only the display colour turns Schwarz. Farbe keeps the value from the transfer
             ' and repeat routines. Those routines overwrite Anzeigefarbe, so this routine must
             ' run after them for the Schwarz to stay.
-            ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = enumColorsBelegung.Schwarz
+            AuflastData.ArrayModule(idxReihe, idxSpalte).Anzeigefarbe = enumColorsBelegung.Schwarz
 
             ' The loop covers the module itself and its eight neighbours. The module itself is
             ' included, so the Schwarz set just above is recomputed by
@@ -2128,7 +2127,7 @@ Module Funktionen_Auflast
                     ' Neighbours outside the grid are skipped, so a module on an edge or in a
                     ' corner refreshes only the five or three cells that exist, plus itself.
                     If (IsValidModul(i, k) = True) Then
-                        ArrayModule(i, k).AktualisiereAnzeigefarbe()
+                        AuflastData.ArrayModule(i, k).AktualisiereAnzeigefarbe()
                     End If
                 Next k
             Next i
@@ -2146,7 +2145,7 @@ Module Funktionen_Auflast
         ' String.Format with 3 and 5 gives "pnlModul_3_5", which parses to {3, 5}. A new
         ' format with an underscore in its prefix, or with the two placeholders swapped, would
         ' break that round trip.
-        Select Case Profil
+        Select Case AuflastData.Profil
             Case AuflastProfil.AluGrid100
                 Return "SplitContainerAluGrid100_{0}_{1}"
 

@@ -18,7 +18,7 @@ Public Class Statik
 
         beta = Math.Abs(beta)
 
-        If Calnovia.ProduktEbene.Carport = ProduktEbene AndAlso
+        If AuflastDaten.ProduktEbene.Carport = ProduktEbene AndAlso
                 globals.GeoDaten.IsoCode = "DE" AndAlso beta <= 10 Then
             Return 0.65
         End If
@@ -50,7 +50,7 @@ Public Class Statik
 
         beta = Math.Abs(beta)
 
-        If Calnovia.ProduktEbene.Carport = ProduktEbene AndAlso
+        If AuflastDaten.ProduktEbene.Carport = ProduktEbene AndAlso
                 globals.GeoDaten.IsoCode = "DE" AndAlso beta <= 10 Then
             Return -0.5
         End If
@@ -291,7 +291,7 @@ Public Class Statik
         Dim beiwert As Single ' Faktor für Zuverlässigkeitsklasse RC1 - RC3.
 
         ' Vergrößerung der Faktoren gemäß Tabelle 18 Dokumentation Montagesysteme.
-        If globals.GeoDaten.Zuverlaessigkeitsverfahren = 1 AndAlso ProduktEbene <> Calnovia.ProduktEbene.Carport Then
+        If globals.GeoDaten.Zuverlaessigkeitsverfahren = 1 AndAlso ProduktEbene <> AuflastDaten.ProduktEbene.Carport Then
             Select Case globals.GeoDaten.Zuverlaessigkeitsklasse ' Vergrößerung der Lasten nach Tabelle 16 pr_EN_1991 - 1 - 4_2_NA_DE.
                 Case Zuverlaessigkeitsklasse.RC1
                     beiwert = 0.9

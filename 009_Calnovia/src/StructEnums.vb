@@ -23,54 +23,10 @@ Public Enum enumSchluesselFarbgebung
     AluGrid100_AttikaAb100cm = 43
 End Enum
 
-Public Enum AuflastProfil
-    LightU07_10 = 0
-    LightU07_10BohrungOben = 1
-    LightU07_13 = 2
-    LightU07_13BohrungOben = 3
-    LightU07_15 = 4
-    LightU07_15BohrungOben = 5
-    ProfilU07_18 = 6
-    ProfilU07_22 = 7
-    AluLight = 8
-    AluGrid = 9
-    AluGrid100 = 10
-End Enum
-
-''' <summary>
-''' These values are used directly as array and row indices in the load calculation. They must
-''' stay contiguous from 0, in this order.
-''' </summary>
-Public Enum AuflastZone
-    ZoneA_Randbereich = 0
-    ZoneB_2teReihe = 1
-    ZoneC_Innenbereich = 2
-    ZoneD = 3
-End Enum
-
 Public Enum Ballastierungstyp
     Punktlasten = 0
     Streckenlasten = 1
     Kiesschuettung = 2
-End Enum
-
-''' <summary>
-''' The enum: different kind of products
-''' </summary>
-Public Enum EnumProduktlinie As Short
-    FS = 0
-    PvMax = 1
-    PvMax3 = 2
-    Terragrid = 3
-End Enum
-
-''' <summary>
-''' The values are implicit (0, 1, 2), so inserting a member shifts every later value.
-''' </summary>
-Public Enum EnumUsedStandard
-    Eurocode
-    US_WindLoads
-    AU_WindActions
 End Enum
 
 ''' <summary>
@@ -123,18 +79,6 @@ End Enum
 Public Enum Modulausrichtung
     Landscape = 0
     Portrait = 1
-End Enum
-
-''' <summary>
-''' No member has value 1, so casting 1 gives an unnamed value.
-''' </summary>
-Public Enum ProduktEbene As Short
-    Freiland = 0
-    Fassade = 2
-    Carport = 3
-    Komponenten = 4
-    Schraegdach = 5
-    Flachdach = 6
 End Enum
 
 Public Enum Rahmung

@@ -56,7 +56,7 @@ Module globals
             ' Every AluGridArt other than these two is treated as AluGrid100 and needs an even
             ' ModuleProReihe.
             Select Case Eingang.AluGridArt
-                Case Alugrid, AlugridMitReserve
+                Case AluGridArt.AluGrid, AluGridArt.AluGridPlus
                     .Profil = AuflastProfil.AluGrid
                 Case Else
                     .Profil = AuflastProfil.AluGrid100

@@ -1,6 +1,6 @@
 Imports Calnovia.Montagesysteme
 
-Namespace Calnovia.Montagesysteme
+Namespace Montagesysteme
     Public Class Calnovia
         Implements IBerechnung
 
@@ -75,8 +75,8 @@ Namespace Calnovia.Montagesysteme
             Dim AnzahlRe As Integer = AuflastData.AnzahlReihen
             Dim AnzahlSpa As Integer = 0
 
-            ' Both AluGrid100 and AluGrid100_2V take the AluGrid100 path.
-            Dim AluGrid100 As Boolean = (p_Konfiguration.AluGridArt = Eingangswerte.AluGridArt.AluGrid100 Or p_Konfiguration.AluGridArt = Eingangswerte.AluGridArt.AluGrid100_2V)
+            ' Both AluGrid100 and AluGrid100Plus take the AluGrid100 path.
+            Dim AluGrid100 As Boolean = (p_Konfiguration.AluGridArt = Eingangswerte.AluGridArt.AluGrid100 Or p_Konfiguration.AluGridArt = Eingangswerte.AluGridArt.AluGrid100Plus)
 
             Dim Zeichnung As New AuflastZeichnung
             Dim Statik As New AuflastStatik
