@@ -109,7 +109,7 @@ Public Class LastberechnungAllgemein
 	End Property
 
 	''' <summary>Summe aus Schneelast und Windlast im Bezug auf die Dachfläche in kN/m^2</summary>
-	Public ReadOnly Property Gesamtlast_kN_m2() As Decimal
+	Public ReadOnly Property Gesamtlast_kN_pro_m2() As Decimal
 		Get
 			Return m_SchneelastWert_kN_pro_m2 + m_WindlastWert_kN_pro_m2
 		End Get

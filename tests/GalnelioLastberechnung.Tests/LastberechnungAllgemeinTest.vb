@@ -27,7 +27,7 @@ Public Class LastberechnungAllgemeinTest
         Assert.Equal(0.85, CDbl(last.SchneelastAmBodenWert_kN_pro_m2), 6)
         Assert.Equal(0.68, CDbl(last.SchneelastWert_kN_pro_m2), 6)
         Assert.Equal(0.65, CDbl(last.WindlastWert_kN_pro_m2), 6)
-        Assert.Equal(1.33, CDbl(last.Gesamtlast_kN_m2), 6)
+        Assert.Equal(1.33, CDbl(last.Gesamtlast_kN_pro_m2), 6)
     End Sub
 
     ' AT (culture name "ar"), site 728 m, snow zone index 1 (factor 2), wind zone index 0
