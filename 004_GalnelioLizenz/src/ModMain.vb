@@ -17,6 +17,7 @@ Public Module ModMain
                             Dim sMessage As String = My.Resources.lblExcepSerial & p_Args(1) & ": " & ex.Message
                             Console.WriteLine(sMessage)
                         End Try
+                        Return
                     End If
                     ' The licence request needs 5 to 9 arguments, counting the option itself; any
                     ' other count throws with the help text as its message.
