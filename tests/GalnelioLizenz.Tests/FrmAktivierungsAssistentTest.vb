@@ -1,0 +1,110 @@
+Imports System.Windows.Forms
+Imports Galnelio.Lizenz
+Imports Xunit
+
+''' <summary>
+''' Der Aktivierungsassistent unter Xvfb: Start, Online-Aktivierung (vom Lizenzserver abgelehnt),
+''' Offline-Aktivierung mit Code (abgelehnt), Anforderung per Telefon und zurück.
+''' </summary>
+Public Class FrmAktivierungsAssistentTest
+
+    Private Shared Function Seite(ByVal p_Form As Form) As AssistentBase
+        Return AlleSteuerelemente(p_Form).OfType(Of AssistentBase)().Single(Function(p) p.Visible)
+    End Function
+
+    Private Shared Iterator Function AlleSteuerelemente(ByVal p_Ctrl As Control) As IEnumerable(Of Control)
+        For Each l_Ctrl As Control In p_Ctrl.Controls
+            Yield l_Ctrl
+            For Each l_Kind As Control In AlleSteuerelemente(l_Ctrl)
+                Yield l_Kind
+            Next
+        Next
+    End Function
+
+    Private Shared Function Ctrl(Of T As Control)(ByVal p_Form As Form, ByVal p_Name As String) As T
+        Dim l_Seite As AssistentBase = Seite(p_Form)
+        Dim l_Gefunden As Control() = l_Seite.Controls.Find(p_Name, True)
+        If l_Gefunden.Length = 0 Then l_Gefunden = p_Form.Controls.Find(p_Name, True)
+        Return DirectCast(l_Gefunden(0), T)
+    End Function
+
+    Private Shared Sub Weiter(ByVal p_Form As Form)
+        Ctrl(Of Button)(p_Form, "buWeiter").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function NeuerAssistent() As FrmAktivierungsAssistent
+        Dim l_Form As New FrmAktivierungsAssistent("Aktivierung", Nothing, "GalnelioTest", "Galnelio", "1.0", Now, 20, False, Function(p_Text) p_Text)
+        l_Form.Show()
+        Application.DoEvents()
+        Return l_Form
+    End Function
+
+    <Fact>
+    Public Sub OnlineAktivierung_vomLizenzserverAbgelehnt()
+        Using l_Server As New Ablehnungsserver(), l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+            Assert.IsType(Of AssistentStart)(Seite(l_Form))
+            Ctrl(Of RadioButton)(l_Form, "radioOnlineAktivierung").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentEingabeSeriennummer)(Seite(l_Form))
+            Ctrl(Of TextBox)(l_Form, "tbSeriennummer").Text = "SN-4711-0815"
+            Weiter(l_Form)
+            ' The connection page holds the proxy settings.
+            Assert.IsType(Of AssistentVerbindenErgebnisDerOnlineAktivität)(Seite(l_Form))
+            Weiter(l_Form)
+            Dim l_Ende As Date = Now.AddSeconds(30)
+            Do While Not TypeOf Seite(l_Form) Is AssistentErgebnisOnlineAktivierung AndAlso Now < l_Ende
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.IsType(Of AssistentErgebnisOnlineAktivierung)(Seite(l_Form))
+            Assert.Equal("Headline_Fehler_Aktivierung_Online", Seite(l_Form).Headline)
+            Assert.Equal(1, l_Server.Anfragen)
+            Assert.False(l_Form.isLicenseValid())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OfflineAktivierung_mitCode_abgelehnt()
+        Dim l_Meldungen As New List(Of String)
+        ModMsgBox.initMsgBox(Function(p_Form, p_Text, p_Stil, p_Titel)
+                                 l_Meldungen.Add(p_Text)
+                                 Return MsgBoxResult.Ok
+                             End Function, Nothing)
+        Try
+            Using l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+                Ctrl(Of RadioButton)(l_Form, "radioAktivierungscodeEintragen").Checked = True
+                Weiter(l_Form)
+                Assert.IsType(Of AssistentOfflineAktivierung)(Seite(l_Form))
+                Ctrl(Of TextBox)(l_Form, "tbSeriennummer").Text = "SN-4711-0815"
+                Ctrl(Of TextBox)(l_Form, "tbAktivierungscode").Text = "ABCD-EFGH-IJKL"
+                Weiter(l_Form)
+                Assert.IsType(Of AssistentLizenzUngueltig)(Seite(l_Form))
+                Assert.Single(l_Meldungen)
+                Assert.False(IO.File.Exists(l_Form.getLicenseFileName()))
+            End Using
+        Finally
+            ModMsgBox.initMsgBox(Nothing, Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnforderungPerTelefon_undZurueck()
+        Using l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+            Ctrl(Of RadioButton)(l_Form, "radioAktivierungscodeAnfordern").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentAuswahlAnforderungsMethode)(Seite(l_Form))
+            Ctrl(Of RadioButton)(l_Form, "radioAnforderungPerTelefon").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentAnforderungPerTelefon)(Seite(l_Form))
+            Ctrl(Of Button)(l_Form, "buZurueck").PerformClick()
+            Application.DoEvents()
+            Assert.IsType(Of AssistentAuswahlAnforderungsMethode)(Seite(l_Form))
+            Ctrl(Of Button)(l_Form, "buZurueck").PerformClick()
+            Application.DoEvents()
+            Assert.IsType(Of AssistentStart)(Seite(l_Form))
+            Assert.False(Ctrl(Of Button)(l_Form, "buZurueck").Enabled)
+        End Using
+    End Sub
+
+End Class
