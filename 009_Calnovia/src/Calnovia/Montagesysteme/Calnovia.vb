@@ -1,7 +1,9 @@
 Imports Calnovia.Montagesysteme
 
 Namespace Montagesysteme
-    Public Class Calnovia
+    ' Friend: a public type Calnovia here would hide the namespace Calnovia from code in
+    ' Calnovia.Montagesysteme of other assemblies; they call Auflastberechnung.Berechne.
+    Friend Class Calnovia
         Implements IBerechnung
 
         ''' <summary>
