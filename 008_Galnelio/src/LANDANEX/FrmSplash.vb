@@ -28,7 +28,12 @@ Public Class FrmSplash
 
 #Region "Methoden"
 
-    Private Function SyncDbWithNetwork() As Boolean
+    Public Sub New(ByVal p_HauptfensterAnlegen As HauptfensterAnlegenHandler, ByVal p_HauptfensterAnzeigen As HauptfensterAnzeigenHandler)
+        MyBase.New(p_HauptfensterAnlegen, p_HauptfensterAnzeigen)
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Function SyncDbWithNetwork() As Boolean
         Dim p_Citrix_path As String
         Dim p_Common_path As String
 
@@ -142,13 +147,13 @@ Public Class FrmSplash
 
 #Region "Initialisieren"
 
-    Public Function HardwareIDsEinlesen() As Boolean
+    Public Overrides Function HardwareIDsEinlesen() As Boolean
         Galnelio.Lizenz.ModSplashScreen.getHardwareIDs(g_strRechnerID1_ProcessorID, g_strRechnerID2_MotherboardSerialNumber, g_strRechnerID3_LogicalDiskVolumeSerialNumber)
 
         Return True
     End Function
 
-    Public Function AnwenderdatenVerschieben() As Boolean
+    Public Overrides Function AnwenderdatenVerschieben() As Boolean
         Dim p_pfad_Common As String
         Dim p_pfad_Anwender As String
         Dim p_pfad_neu As String
@@ -244,7 +249,7 @@ Public Class FrmSplash
     End Function
 
 
-    Public Function DefaultStandorteKopieren() As Boolean
+    Public Overrides Function DefaultStandorteKopieren() As Boolean
         Dim p_citrix_path_Sourcecode As String
         Dim p_Common_path As String
         Dim p_citrix_path_DocumentsAndSettingsStandorteVerzeichnis As String
@@ -305,7 +310,7 @@ Public Class FrmSplash
     End Function
 
 
-    Public Function KreditKonditionenKopieren() As Boolean
+    Public Overrides Function KreditKonditionenKopieren() As Boolean
         Dim p_path_Src_credit_terms As String
         Dim p_path_Dst_credit_terms As String
         Dim pfadArr() As String
@@ -336,7 +341,7 @@ Public Class FrmSplash
 
     End Function
 
-    Public Function DatenbankenKopieren() As Boolean
+    Public Overrides Function DatenbankenKopieren() As Boolean
         Dim p_release_full As Boolean
         Dim p_path_Dst_db As String
         Dim p_path_Src_db As String
@@ -368,7 +373,7 @@ Public Class FrmSplash
         End Try
     End Function
 
-    Public Function initLaenderfreigaben() As Boolean
+    Public Overrides Function initLaenderfreigaben() As Boolean
 
         Try
 
@@ -396,7 +401,7 @@ Public Class FrmSplash
         End Try
     End Function
 
-    Public Function DatenbankenEinlesen() As Boolean
+    Public Overrides Function DatenbankenEinlesen() As Boolean
         Try
             reloadDatenbanken()
             Return True
@@ -451,7 +456,7 @@ Public Class FrmSplash
         Return False
     End Function
 
-    Public Function initStandorte() As Boolean
+    Public Overrides Function initStandorte() As Boolean
         Try
 
             Galnelio.Standort.Standort.StandorteCrypted = True
@@ -672,7 +677,7 @@ Public Class FrmSplash
     End Function
 
 #End Region
-    Public Function LizenzGueltig() As Boolean
+    Public Overrides Function LizenzGueltig() As Boolean
         Dim p_pfad_LizenzAlt As String
         Dim p_SoftwareLevel As Object
         Dim FrmMsgBox_temp As FrmMsgBox
