@@ -6,6 +6,15 @@ namespace Galnelio.Wirtschaftlichkeit
     {
         // The built-in tables hold no entries of their own, so a key without a registered
         // callback is shown as it is.
+        /// <summary>
+        /// Stands for the lookup of the code's hidden strings. It decodes nothing: the number is
+        /// returned as text.
+        /// </summary>
+        public static string GetString(int p_Nummer)
+        {
+            return p_Nummer.ToString();
+        }
+
         private void InitTableDE(int index)
         {
             strings[index] = new Hashtable();

@@ -14,6 +14,27 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public class Address : DocData
     {
+        public Address(DocData parent, bool isDemo)
+            : base(parent)
+        {
+            _isDemo = isDemo;
+            type = AddressType.Person;
+            sex = Sex.Male;
+            name = string.Empty;
+            firmenname = string.Empty;
+            firstName = string.Empty;
+            street = string.Empty;
+            zip = string.Empty;
+            city = string.Empty;
+            country = string.Empty;
+            phoneNumber = string.Empty;
+            eMail = string.Empty;
+            internet = string.Empty;
+            fax = string.Empty;
+            logoFileName = string.Empty;
+        }
+
+
         // Flag to set whether the data has been modified
         /// <summary>
         /// Backing store for the is modified flag. The flag tells whether or not

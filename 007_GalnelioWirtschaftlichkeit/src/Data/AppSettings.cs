@@ -15,6 +15,23 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// </summary>
 	public class AppSettings : Document
 	{
+		/// <summary>
+		/// Einstellungen mit den Vorgaben; die Nutzerdaten, Kreditkonditionen und
+		/// Vergütungstabellen hängen an diesem Dokument.
+		/// </summary>
+		public AppSettings(bool isDemo)
+		{
+			_isDemo = isDemo;
+			fileExt = "wirt";
+			helpFile = string.Empty;
+			projectDir = string.Empty;
+			vat = 19;
+			user = new Address(this, isDemo);
+			credConManager = new CredConManager(this);
+			paymentEegApplication = new PaymentEeg(this);
+			paymentEegUser = new PaymentEeg(this);
+		}
+
         /// <summary>
         /// Static because the path helpers and ReadFromFile use it without an instance. It is also
         /// the name of the embedded default resource.
@@ -265,13 +282,13 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 			{
 				int count;
 				byte[] buf = new byte[4096];
-				assembly = Assembly.GetEntryAssembly();
+				assembly = typeof(AppSettings).Assembly;
 				// An existing settings file is never overwritten, so user changes survive. The
 				// embedded default is copied only the first time.
 				if (File.Exists(p_path + "\\" + fileName))
 					return;
 				
-				// The resource is looked up by this exact manifest name in the entry assembly. If
+				// The resource is looked up by this exact manifest name in this assembly. If
 				// it is missing, the stream is null, the loop throws, and the exception is
 				// swallowed.
 				sourceFile = assembly.GetManifestResourceStream("settings.xml");

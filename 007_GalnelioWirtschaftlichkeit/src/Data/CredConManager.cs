@@ -15,6 +15,13 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// </summary>
 	public class CredConManager : DocData
 	{
+		public CredConManager(DocData parent)
+			: base(parent)
+		{
+			creditConditions = new ArrayList();
+		}
+
+
 		static private string fileName = "CreditConditions.xml";
 		
 		private string directory;
@@ -396,7 +403,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 		{
 			try
 			{
-				Assembly myAssembly=Assembly.GetEntryAssembly();
+				Assembly myAssembly=typeof(CredConManager).Assembly;
 				Stream input=null;
 				int i=0;
 				byte[] data=new byte[4096];

@@ -6,6 +6,19 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 	/// Die Kreditdaten
 	/// </summary>
 	public class Credit : Galnelio.Wirtschaftlichkeit.Data.DocData, Galnelio.Wirtschaftlichkeit.Data.IDocDataChange {
+		/// <summary>
+		/// Kopie eines Kredits; Kondition und Variante werden geteilt
+		/// </summary>
+		public Credit(Wirtschaftlichkeit.Data.DocData parent, Credit credit)
+			: this(parent) {
+			this.amount = credit.amount;
+			this.year = credit.year;
+			this.Condition = credit.condition;
+			this.variant = credit.variant;
+			this.isModified = false;
+		}
+
+
 		#region Attribute
 		private bool isModified = false;
 		private decimal amount;

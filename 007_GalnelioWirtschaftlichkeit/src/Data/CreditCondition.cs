@@ -11,6 +11,50 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// </summary>
 	public class CreditCondition : DocData
 	{
+		public CreditCondition(DocData parent)
+			: base(parent)
+		{
+			name = string.Empty;
+			description = string.Empty;
+			amortFreq = 1;
+			date = DateTime.Now;
+			variants = new ArrayList();
+		}
+
+		/// <summary>
+		/// Kopie einer Kondition samt Kopien ihrer Varianten
+		/// </summary>
+		public CreditCondition(DocData parent, CreditCondition condition)
+			: this(parent, condition, condition.name)
+		{
+		}
+
+		/// <summary>
+		/// Kopie einer Kondition unter einem anderen Namen
+		/// </summary>
+		public CreditCondition(DocData parent, CreditCondition condition, string newName)
+			: this(parent)
+		{
+			name = newName;
+			payout = condition.payout;
+			amortMethod = condition.amortMethod;
+			amortFreq = condition.amortFreq;
+			programCredit = condition.programCredit;
+			preAmort = condition.preAmort;
+			hasInterestInc = condition.hasInterestInc;
+			interestInc = condition.interestInc;
+			description = condition.description;
+			date = condition.date;
+			conditionTyp = condition.conditionTyp;
+			ansparanteil = condition.ansparanteil;
+			projektspezifisch = condition.projektspezifisch;
+			foreach (CreditVariant variant in condition.variants)
+			{
+				variants.Add(new CreditVariant(this, variant));
+			}
+		}
+
+
 		#region Datamembers and Accessors
 
 		private bool isModified;

@@ -2,6 +2,27 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 {
 	public class CreditVariant : DocData
 	{
+		public CreditVariant(DocData parent)
+			: base(parent)
+		{
+			name = string.Empty;
+		}
+
+		/// <summary>
+		/// Kopie einer Variante unter einem neuen übergeordneten Datenmodul
+		/// </summary>
+		public CreditVariant(DocData parent, CreditVariant variant)
+			: this(parent)
+		{
+			name = variant.name;
+			period = variant.period;
+			periodAmortisationFree = variant.periodAmortisationFree;
+			interestBinding = variant.interestBinding;
+			interest = variant.interest;
+			guthabenzins = variant.guthabenzins;
+		}
+
+
 		private bool isModified;
 		private string name;
 		private int period;

@@ -47,8 +47,16 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         /// </summary>
         protected virtual bool DataChanged()
         {
+            return DataChanged(this);
+        }
+
+        /// <summary>
+        /// Meldet die Änderung eines Datenmoduls an das Dokument
+        /// </summary>
+        protected bool DataChanged(DocData data)
+        {
             Document doc = Doc;
-            return doc != null && doc.DocumentChanged(this);
+            return doc != null && doc.DocumentChanged(data);
         }
     }
 }

@@ -5,6 +5,20 @@ using System.Collections;
 
 namespace Galnelio.Wirtschaftlichkeit.Data {
 	public class Eigenstromnutzung : DocData {
+		public Eigenstromnutzung(DocData parent)
+			: base(parent)
+		{
+			m_KostenArtNetzbezug = EnumKosten.brutto;
+			m_VStAbzugsberechtigt = EnumJaNein.Nein;
+			m_PersonenIdentitaet = EnumJaNein.Ja;
+			m_PreissteigerungDetail = new Hashtable();
+			m_EEGUmlage_CtProkWhDetail = new Hashtable();
+			m_DirektverbrauchDetail = new Hashtable();
+			m_RegelmaessigeKostenDetail = new Hashtable();
+			m_EinmaligeKostenDetail = new Hashtable();
+		}
+
+
 
 		#region Felder
 

@@ -7,6 +7,15 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 {
 	public class Financing : DocData
 	{
+		public Financing(DocData parent)
+			: base(parent)
+		{
+			credits = new ArrayList();
+			interestDetail = new Hashtable();
+			creditInterestDetail = new Hashtable();
+		}
+
+
 		private bool isModified;
 
 		// Kredite

@@ -10,6 +10,24 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public class Installation : DocData
     {
+        public Installation(DocData parent, bool isDemo)
+            : base(parent)
+        {
+            _isDemo = isDemo;
+            type = InstallationType.RoofInstallation;
+            durationType = DurationType.EegDuration;
+            duration = 20;
+            profitDetail = new Hashtable();
+            paymentDetail = new Hashtable();
+            powerlossDetail = new Hashtable();
+            paymentAfterEegDetails = new Hashtable();
+            artLeistungsminderung = ArtLeistungsminderungTyp.gesamt;
+            _Projektnotiz = string.Empty;
+            investmentCosts = new InvestmentCosts(this);
+            runningCosts = new RunningCosts(this);
+        }
+
+
         #region Felder
 
         /// <summary>

@@ -11,6 +11,13 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public class InvestmentCosts : DocData
     {
+        public InvestmentCosts(DocData parent)
+            : base(parent)
+        {
+            type = InvestmentCostType.Total;
+        }
+
+
         private bool isModified;
 
         private InvestmentCostType type;

@@ -18,6 +18,16 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public partial class PaymentEeg : DocData
     {
+        /// <summary>Schlüssel des Landes Deutschland in der Einspeisevergütungsdatei</summary>
+        public const string Default_Land_Deutschland = "de";
+
+        public PaymentEeg(DocData parent)
+            : base(parent)
+        {
+            initYears();
+        }
+
+
 
 
         /// <summary>

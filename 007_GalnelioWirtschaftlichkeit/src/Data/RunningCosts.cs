@@ -2,7 +2,6 @@ using System;
 using System.Collections;
 using System.Windows.Forms;
 using System.Xml;
-using Galnelio.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
@@ -12,6 +11,16 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// </summary>
 	public class RunningCosts :DocData
 	{
+		public RunningCosts(DocData parent)
+			: base(parent)
+		{
+			type = RunningCostsType.Percentage;
+			annualIncreaseDetail = new Hashtable();
+			totalCostsDetail = new Hashtable();
+			repairReserveDetail = new Hashtable();
+		}
+
+
 		#region Field
 		private bool isModified;
 		private decimal annualIncrease;

@@ -1,12 +1,22 @@
 using System;
 using System.Xml;
 using System.Collections;
-using Galnelio.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
 	public class Tax : DocData
 	{
+		public Tax(DocData parent)
+			: base(parent)
+		{
+			depreciationType = DepreciationType.Linear;
+			depreciationDuration = 20;
+			specDeprDivision = new decimal[5];
+			incomeTaxDetail = new Hashtable();
+			customerType = CustomerType.Person;
+		}
+
+
 		bool isModified;
 		bool hasVAT;
 		decimal vat;
