@@ -9,7 +9,7 @@ Imports Galnelio.Dachzeichnung.Controls.Arbeitsanweisungen
 Imports System.Linq
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Properties"
@@ -93,7 +93,7 @@ Partial Public Class RoofElemente
             If parentRoof.DatenZeichnung.HochsickenAnzeigen Then
                 Return getVertikaleDk(m_ListeDachkonstruktion, parentRoof.DatenZeichnung.HochsickenAnzeigen)
             Else
-                If parentRoof.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                If parentRoof.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return getHorizontaleDk(m_ListeDachkonstruktion)
                 Else
                     Return getVertikaleDk(m_ListeDachkonstruktion, parentRoof.DatenZeichnung.HochsickenAnzeigen)

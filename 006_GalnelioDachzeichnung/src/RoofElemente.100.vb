@@ -5,7 +5,7 @@ Imports System.Runtime.CompilerServices
 Imports System.Runtime.InteropServices
 
 Partial Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
     ''' <summary>

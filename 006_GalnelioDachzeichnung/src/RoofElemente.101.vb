@@ -8,7 +8,7 @@ Imports System.Runtime.CompilerServices
 #End Region
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Hilfsfunktionen"
@@ -347,10 +347,6 @@ Partial Public Class RoofElemente
         Return DirectCast(e, Galnelio.Dachzeichnung.Data.Dachzeichnung).Dachart
     End Function
 
-    <MethodImpl(MethodImplOptions.NoInlining)>
-    Friend Shared Function GetAusrichtungGrad(e As Object) As Integer
-        Return DirectCast(e, Galnelio.Dachzeichnung.Data.Dachzeichnung).Ausrichtung_grad
-    End Function
 
     <MethodImpl(MethodImplOptions.NoInlining)>
     Friend Shared Function CallGetModulAusrichtung(e As Object) As Integer
@@ -474,10 +470,6 @@ Partial Public Class RoofElemente
         DirectCast(e, System.Drawing.Graphics).DrawImage(DirectCast(g, Image), j, o)
     End Sub
 
-    <MethodImpl(MethodImplOptions.NoInlining)>
-    Friend Shared Sub SetAusrichtungGrad(e As Object, value As Integer)
-        DirectCast(e, UserRoofComplete).Ausrichtung_grad = value
-    End Sub
 
     <MethodImpl(MethodImplOptions.NoInlining)>
     Friend Shared Function GetAllowXYPfeil(e As Object) As Boolean
@@ -515,10 +507,6 @@ Partial Public Class RoofElemente
         Return DirectCast(e, Galnelio.Dachzeichnung.Controls.ModulField).ModulAbstand_mm
     End Function
 
-    <MethodImpl(MethodImplOptions.NoInlining)>
-    Friend Shared Function GetIstHochformat(e As Object) As Boolean
-        Return DirectCast(e, Galnelio.Dachzeichnung.Controls.ModulField).IstHochformat
-    End Function
 
     <MethodImpl(MethodImplOptions.NoInlining)>
     Friend Shared Function SizeToPoint(e As Size) As Point

@@ -2,7 +2,7 @@ Imports Galnelio.Typ
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
 #Region "Eigene Eigenschaften"
 

@@ -6,7 +6,7 @@ Imports System.Drawing.Printing
 Imports Galnelio.Verschattung
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage 'Autoèbersetzung
     
     Partial Friend Class b

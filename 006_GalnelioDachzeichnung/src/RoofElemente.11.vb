@@ -3,7 +3,7 @@ Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
     ''' <summary>
@@ -408,7 +408,7 @@ Partial Public Class RoofElemente
         Set(ByVal value As Boolean)
             m_StatikNeuBerechnenNotwendig = value
             If value AndAlso Me.ListePVModule IsNot Nothing Then
-                For Each modul As PVModul In Me.ListePVModule
+                For Each modul As Controls.PVModul In Me.ListePVModule
                     If modul.Visible Then
                         modul.setzeStatikBerechnungGueltig(False)
                         modul.aktiviereStatikBerechnung_memberReset()

@@ -1,7 +1,7 @@
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Member"

@@ -1,10 +1,9 @@
 Imports System.Drawing.Drawing2D
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
-    Public Property ListeZusammengefassteModulfelder() As List(Of Controls.ZusammengefasstesModulFeld)
 
     Public Sub LeseZusammenhaengendeModulfelderEin(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
         ' m_ListeModulFelder must already be loaded; otherwise every group ends up with an empty
@@ -109,7 +108,6 @@ Partial Public Class RoofElemente
         setSchatten(p_DatenDachzeichnung.ListeSchatten, String.Empty, String.Empty)
     End Sub
 
-    Public Property ListeDachkonstruktion() As List(Of Controls.Dachkonstruktion)
     Public Sub LeseDachkonstruktionEin(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
         ' With no construction in the data, SetDachkonstruktion(True) builds it, and
         ' ListeDachkonstruktion is not reassigned here.
@@ -157,16 +155,15 @@ Partial Public Class RoofElemente
 
         ' If the roof type still has no construction of its own kind, it is generated. At most one
         ' branch runs.
-        If getDachObjekt(p_DatenDachzeichnung) = Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
+        If getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
             SetDachkonstruktion(True)
-        ElseIf getDachObjekt(p_DatenDachzeichnung) = Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
+        ElseIf getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
             SetDachkonstruktion(True)
-        ElseIf IstBlechdach(p_DatenDachzeichnung) AndAlso getDachkonstruktion(Typ.Dachkonstruktion.BLECHDACH).Count = 0 Then
+        ElseIf IstBlechdach(p_DatenDachzeichnung) AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.BLECHDACH).Count = 0 Then
             SetDachkonstruktion(True)
         End If
     End Sub
 
-    Public Property listeQuerlattung() As List(Of Controls.Dachkonstruktion)
 
     Public Sub LeseQuerlattungEin(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
         ' The list is always replaced, and stays empty when the drawing has no battens.

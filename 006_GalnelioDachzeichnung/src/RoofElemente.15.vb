@@ -2,7 +2,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     Public Sub LeseSchienenEin(p_DatenDachzeichnung As Data.Dachzeichnung)

@@ -70,7 +70,7 @@ Partial Public Class RoofElemente
             Me.UpdateScreen(Me.parentRoof)
         End If
     End Sub
-    Public Function AddModul(modul As Controls.PVModul, Optional p_roofeinlesen As Boolean = False) As Boolean
+    Public Overloads Function AddModul(modul As Controls.PVModul, Optional p_roofeinlesen As Boolean = False) As Boolean
         Try
             If Me.m_ListePVModule Is Nothing Then
                 m_ListePVModule = New List(Of Controls.PVModul)()

@@ -2,7 +2,7 @@ Imports Galnelio.Sprache
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     'Speichert die Dachabmessung in der Klasse aber auch auf dem angepassen Dach

@@ -149,7 +149,7 @@ Partial Public Class RoofElemente
             Dim listeRechts As New List(Of Integer)
             ' Purlin and concrete roofs are checked on the top and bottom edges of the module
             ' field, while rafter roofs are checked on the left and right edges.
-            If Me.parentRoof.getTypeDachkonstruktion = Typ.Dachkonstruktion.PFETTENDACH OrElse Me.parentRoof.getTypeDachkonstruktion = Typ.Dachkonstruktion.BETONDACH Then
+            If Me.parentRoof.getTypeDachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH OrElse Me.parentRoof.getTypeDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
                 Dim startID As Integer = -1
                 Dim endID As Integer = -1
                 GetStartIDEndDachkonstrukionOfModulfeld(p_modulfeldID, startID, endID)
@@ -174,7 +174,7 @@ Partial Public Class RoofElemente
                         End If
                     End If
                 End If
-            ElseIf Me.parentRoof.getTypeDachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+            ElseIf Me.parentRoof.getTypeDachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                 Dim startID As Integer = -1
                 Dim endID As Integer = -1
                 GetStartIDEndDachkonstrukionOfModulfeld(p_modulfeldID, startID, endID)

@@ -2,15 +2,9 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-	Inherits Panel
+	Inherits System.Windows.Forms.Panel
 	Implements IControlMultiLanguage
 
-	Public Property PvGeneratorEinheiten As List(Of IGeneratorEinheit)
-	Public Property ListePVModule As List(Of PVModul)
-	Public Property ListeModulFelder As List(Of ModulField)
-	Public Property RoofpointsControls As List(Of Controls.Roofpoint)
-	Public Property listeAnschlussDosenPVModul As List(Of AnschlussDosePVModul)
-	Public Property listeKabel As List(Of Kabel)
 
 	''' <summary>
 	''' Marks every panel whose intID is listed in arrPVmodule of the field with this ID. An

@@ -9,7 +9,7 @@ Imports Galnelio.Sprache
 Imports System.Collections.Generic
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Attribute & Properties"

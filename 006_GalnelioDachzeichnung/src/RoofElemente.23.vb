@@ -7,7 +7,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
 
 

@@ -6,12 +6,10 @@ Imports Galnelio.Dachzeichnung.RoofDesignerModule
 Imports Galnelio.Helper
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 
-    Public Declare Auto Function GetAsyncKeyState Lib "user32.dll" ( _
-     ByVal nVirtKey As System.Windows.Forms.Keys) As IntPtr
 
 
 
@@ -130,8 +128,7 @@ Partial Public Class RoofElemente
                 If Not IsSelectionLocked() Then
                     ' Linke Strg-Taste gedrückt?
                     keyCode = New IntPtr(162)
-                    ' GetAsyncKeyState returns non-zero when the key is down or was pressed since
-                    ' the previous call, so any non-zero result counts as held.
+                    ' GetAsyncKeyState returns non-zero while the key is held.
                     If GetAsyncKeyState(CType(CInt(keyCode), Keys)) <> CType(0L, IntPtr) Then
                         AddToSelection()
                     End If

@@ -8,7 +8,7 @@ Imports Galnelio.Dachzeichnung.Globals
 #End Region 'Imports
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Felder"

@@ -1,6 +1,6 @@
 Option Strict Off
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Atribute"

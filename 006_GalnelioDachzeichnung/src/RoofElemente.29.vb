@@ -11,7 +11,7 @@ Imports Galnelio.Sprache
 #End Region 'Imports Framework
 
 Partial Public Class RoofElemente
-	Inherits Panel
+	Inherits System.Windows.Forms.Panel
 	Implements IControlMultiLanguage
 
 #Region "Fields"

@@ -8,7 +8,7 @@ Imports System.IO.MemoryStream
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 

@@ -8,7 +8,7 @@ Imports Galnelio.Verschattung
 
 
 Partial Public Class RoofElemente
-   Inherits Panel
+   Inherits System.Windows.Forms.Panel
    Implements IControlMultiLanguage
 
 #Region " Variablen "

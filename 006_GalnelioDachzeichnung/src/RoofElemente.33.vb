@@ -5,7 +5,7 @@ Imports Galnelio.Sprache
 Imports Galnelio.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Member"

@@ -9,7 +9,7 @@ Imports Galnelio.Helper.GeneralyHelper
 #End Region
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Attribute"
@@ -188,14 +188,14 @@ Partial Public Class RoofElemente
         Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Richtung.Rechts)
     End Function
     Public Function getKragArmLaengeVonModulFeldIDUnten_cm(ByVal p_FeldID As Integer) As Single
-        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Richtung.Unten)
+        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Galnelio.Typ.Richtung.Unten)
     End Function
 
     ''' <summary>
     ''' For PFETTENDACH only Unten and Oben are evaluated, and for SPARRENDACH only Links and
     ''' Rechts. Any other combination, or a missing start or end element (-1), returns 0.
     ''' </summary>
-    Public Function getKragArmLaengeVonModulFeldID_cm(ByVal p_FeldID As Integer, ByVal p_Richtung As Richtung) As Single
+    Public Function getKragArmLaengeVonModulFeldID_cm(ByVal p_FeldID As Integer, ByVal p_Richtung As Galnelio.Typ.Richtung) As Single
         Dim l_minX_mm, l_maxY_mm As Single
         Dim ret As Single
         Dim l_StartDachkonstruktionID As Integer

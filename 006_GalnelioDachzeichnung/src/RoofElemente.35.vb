@@ -5,7 +5,7 @@ Imports Galnelio.Zeichnung.Verschattung
 
 Partial Public Class RoofElemente
 
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 
@@ -15,10 +15,8 @@ Partial Public Class RoofElemente
 
 #Region "Private Definitionen"
 
-    Public Property ListeModulFelder As List(Of ModulField)
 
 
-    Public Property ListeZusammengefassteModulfelder As List(Of ZusammengefasstesModulFeld)
 
     ''' <summary>
     ''' Groups touching module fields into combined fields and rebuilds the list from scratch on

@@ -78,7 +78,7 @@ Partial Public Class RoofElemente
 
         ' Captures the grab position of the module with SelectedModulID before moving. The
         ' comparison after the move relies on this value.
-        For Each pvmodul As PVModul In m_ListePVModule
+        For Each pvmodul As Controls.PVModul In m_ListePVModule
             If pvmodul.ModulID = Me.SelectedModulID Then
                 new_AnfassPosition = pvmodul.PositionInMM
             End If
@@ -131,7 +131,7 @@ Partial Public Class RoofElemente
         End Try
 
         ' Shading is updated for every module's row after any attempt, including a rejected one.
-        For Each pvmodul As PVModul In m_ListePVModule
+        For Each pvmodul As Controls.PVModul In m_ListePVModule
             Me.UpdateVerschattung(ModVerschattung.getShadyIDPVModulRow(Me.getPVModulRow(pvmodul.ModulID), -1))
 
             If pvmodul.ModulID = Me.SelectedModulID Then
@@ -220,11 +220,11 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Berechnet die Anzahl Module pro Zeile
     ''' </summary>
-    Private Function getAnzahlZeilenModule(ByVal p_pvmoduleList As List(Of PVModul)) As Integer
+    Private Function getAnzahlZeilenModule(ByVal p_pvmoduleList As List(Of Controls.PVModul)) As Integer
         Dim p As Single = 0F
         Dim i As Integer = 0
 
-        For Each pvmodule As PVModul In p_pvmoduleList
+        For Each pvmodule As Controls.PVModul In p_pvmoduleList
             ' Zero marks "no reference yet". The count covers every module sharing the reference
             ' X, not only adjacent ones, e.g. X = 100, 100, 250, 100 gives 3.
             If p = 0.0 Then
@@ -242,11 +242,11 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Berechnet die Anzahl Module pro Spalte
     ''' </summary>
-    Private Function getAnzahlSpaltenModule(ByVal p_pvmoduleList As List(Of PVModul)) As Integer
+    Private Function getAnzahlSpaltenModule(ByVal p_pvmoduleList As List(Of Controls.PVModul)) As Integer
         Dim p As Single = 0F
         Dim i As Integer = 0
 
-        For Each pvmodule As PVModul In p_pvmoduleList
+        For Each pvmodule As Controls.PVModul In p_pvmoduleList
             ' Same counting as the row count, on Y, e.g. Y = 50, 50, 80 gives 2.
             If p = 0.0 Then
                 p = pvmodule.PositionInMM.Y
@@ -311,7 +311,7 @@ Partial Public Class RoofElemente
     ''' Prüft ob ein Modul selektiert wurde
     ''' </summary>
     Private Function istEinModulSelektiert() As Boolean
-        Dim i As PVModul
+        Dim i As Controls.PVModul
 
         For Each i In m_ListePVModule
             If i.isActiveModul Then
@@ -342,10 +342,10 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Berechnet Anzahl Spalten von ModulListe
     ''' </summary>
-    Private Function getAnzahlSpaltenVonModulen(ByVal p_pvmodule As List(Of PVModul)) As Integer
+    Private Function getAnzahlSpaltenVonModulen(ByVal p_pvmodule As List(Of Controls.PVModul)) As Integer
         Dim liste_SpaltenByX As New List(Of Single)
 
-        For Each Module_Set As PVModul In p_pvmodule
+        For Each Module_Set As Controls.PVModul In p_pvmodule
             ' Counts distinct X values by exact Single equality, e.g. X = 0, 1000, 1000, 2000
             ' gives 3 columns. X values that differ slightly count as separate columns.
             If Not liste_SpaltenByX.Contains(Module_Set.PositionInMM.X) Then

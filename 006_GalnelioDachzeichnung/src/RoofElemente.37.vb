@@ -3,7 +3,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Zeichnung.Verschattung
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Variablen"

@@ -7,7 +7,7 @@ Imports Galnelio.Typ
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     Private Function IsModulInRectAngle(modul As PVModul, rect As RectangleF) As Boolean

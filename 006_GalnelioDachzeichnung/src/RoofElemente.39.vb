@@ -5,7 +5,7 @@ Imports System.Drawing.Drawing2D
 '''     Darstellung der Roof Elements auf dem Panel inkl.
 ''' </summary>
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Private Member Global"

@@ -7,7 +7,7 @@ Imports System.ComponentModel
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
     Private Sub init_pictureBoxen()
@@ -88,21 +88,21 @@ Partial Public Class RoofElemente
     Private Sub init_Listen()
         Me.m_arrSchatten = New List(Of Shadow)
 
-        Me.m_ListeStoerObjekte = New List(Of Dachobjekt)
+        Me.m_ListeStoerObjekte = New List(Of Controls.Dachobjekt)
 
-        Me.m_ListePVModule = New List(Of PVModul)
+        Me.m_ListePVModule = New List(Of Controls.PVModul)
 
-        Me.m_ModulFelderOld = New List(Of ModulField)()
+        Me.m_ModulFelderOld = New List(Of Controls.ModulField)()
 
-        Me.m_ListeModulFelder = New List(Of ModulField)
+        Me.m_ListeModulFelder = New List(Of Controls.ModulField)
 
-        Me.m_RoofpointsControls = New List(Of Roofpoint)
+        Me.m_RoofpointsControls = New List(Of Controls.Roofpoint)
 
-        Me.m_Rafterpoints = New List(Of RafterPoint)
+        Me.m_Rafterpoints = New List(Of Controls.RafterPoint)
 
-        Me.m_ListeSchienen = New List(Of Rail)
+        Me.m_ListeSchienen = New List(Of Controls.Rail)
 
-        Me.m_ListeDachkonstruktion = New List(Of Dachkonstruktion)
+        Me.m_ListeDachkonstruktion = New List(Of Controls.Dachkonstruktion)
 
 
     End Sub
@@ -152,25 +152,25 @@ Partial Public Class RoofElemente
         ' Each element list may be Nothing and is then skipped; otherwise every element sets up
         ' its own context menu.
         If Not Me.ListePVModule Is Nothing Then
-            For Each m_PVModul As PVModul In Me.ListePVModule
+            For Each m_PVModul As Controls.PVModul In Me.ListePVModule
                 m_PVModul.initEntsprechendKontextMenü()
             Next
         End If
 
         If Not Me.ListeDachkonstruktion Is Nothing Then
-            For Each vDachKonst As Dachkonstruktion In Me.ListeDachkonstruktion
+            For Each vDachKonst As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
                 vDachKonst.initEntsprechendKontextMenü()
             Next
         End If
 
         If Not Me.ListeSchienen Is Nothing Then
-            For Each vSchiene As Rail In Me.ListeSchienen
+            For Each vSchiene As Controls.Rail In Me.ListeSchienen
                 vSchiene.initEntsprechendKontextMenu()
             Next
         End If
 
         If Not Me.RafterPoints Is Nothing Then
-            For Each vRafterPoint As RafterPoint In Me.RafterPoints
+            For Each vRafterPoint As Controls.RafterPoint In Me.RafterPoints
                 vRafterPoint.initEntsprechendKontextMenü()
             Next
         End If
@@ -183,7 +183,7 @@ Partial Public Class RoofElemente
         End If
 
         If Not Me.listeKabel Is Nothing Then
-            For Each vKabel As Kabel In Me.listeKabel
+            For Each vKabel As Controls.Kabel In Me.listeKabel
                 vKabel.initEntsprechendKontextMenü()
             Next
         End If

@@ -8,7 +8,7 @@ Imports Galnelio.Dachzeichnung.GraphicData
 Imports Galnelio.Interface
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Events"
@@ -109,7 +109,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Private Sub updatePVObjektPosisiontDurchVerschiebung()
         If m_ListePVModule IsNot Nothing Then
-            For Each modul As PVModul In m_ListePVModule
+            For Each modul As Controls.PVModul In m_ListePVModule
                 If modul.IsSelected Then
                     UpdateModulInfo(modul)
                     Exit Sub
@@ -118,7 +118,7 @@ Partial Public Class RoofElemente
         End If
 
         If ListeStoerObjekte IsNot Nothing Then
-            For Each objekt As Dachobjekt In ListeStoerObjekte
+            For Each objekt As Controls.Dachobjekt In ListeStoerObjekte
                 If objekt.IsSelected Then
                     UpdateSelectedDachobjektChanged(objekt)
                     Exit Sub
@@ -138,7 +138,7 @@ Partial Public Class RoofElemente
     End Sub
 
     Private Sub SelectEinStoerObject()
-        Dim erstesObjekt As Dachobjekt = Nothing
+        Dim erstesObjekt As Controls.Dachobjekt = Nothing
 
         RaiseEvent WaitingStatusChanged(True)
 
@@ -173,7 +173,7 @@ Partial Public Class RoofElemente
 
     Private Function istEinStoerobjektSelektiert() As Boolean
         If ListeStoerObjekte IsNot Nothing Then
-            For Each objekt As Dachobjekt In ListeStoerObjekte
+            For Each objekt As Controls.Dachobjekt In ListeStoerObjekte
                 If objekt.IsSelected Then
                     Return True
                 End If
@@ -182,7 +182,7 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Private Function IsStoerObjectInRectAngle(ByVal p_disturbObject As Dachobjekt, ByVal rect As RectangleF) As Boolean
+    Private Function IsStoerObjectInRectAngle(ByVal p_disturbObject As Controls.Dachobjekt, ByVal rect As RectangleF) As Boolean
         ' The object must lie fully inside the rectangle, with the edges counted as inside.
         If p_disturbObject.Location.X < rect.X Or p_disturbObject.Location.Y < rect.Y Then
             Return False
@@ -190,7 +190,7 @@ Partial Public Class RoofElemente
         Return p_disturbObject.Location.X + p_disturbObject.Width <= rect.Location.X + rect.Width And p_disturbObject.Location.Y + p_disturbObject.Height <= rect.Location.Y + rect.Height
     End Function
 
-    Private Function GetDachobjektUnterMaus(ByVal p_MousePosition As Point) As Dachobjekt
+    Private Function GetDachobjektUnterMaus(ByVal p_MousePosition As Point) As Controls.Dachobjekt
         If m_ListeStoerObjekte Is Nothing Then
             Return Nothing
         End If

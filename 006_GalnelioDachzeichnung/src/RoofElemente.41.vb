@@ -1,7 +1,7 @@
 Imports Galnelio.Dachzeichnung.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
     ''' <summary>

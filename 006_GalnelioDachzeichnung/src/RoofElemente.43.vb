@@ -1,7 +1,7 @@
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 

@@ -9,7 +9,7 @@ Imports Galnelio.Sprache
 Imports Galnelio.Helper
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
 #Region "Deklarationen Delegates"
 
@@ -21,7 +21,6 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Auto-implemented and may be Nothing; each use here checks for Nothing first.
     ''' </summary>
-    Public Property ListeStoerObjekte() As List(Of Dachobjekt)
 
     ''' <summary>
     ''' Creates a roof obstacle control placed at p_position and returns it. It is not added to

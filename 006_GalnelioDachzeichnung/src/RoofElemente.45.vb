@@ -1,4 +1,4 @@
-Partial Public Class RoofElemente : Inherits Panel
+Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
 #Region " Private Felder "
 #End Region
 #Region " Private Felder für Kontextmenu "

@@ -8,7 +8,7 @@ Imports Galnelio.Sprache
 ''' Template für eigene Dachelemente
 ''' </summary>
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     ''' <summary>

@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
     ''' gibt die Dachkonstrukution mit der minimal größten reichenden Position zurück
     ''' </summary>
     ''' <remarks></remarks>
-    Private Function getDachkonstruktionLautPos(ByVal p_pos_cm As Single, ByVal p_naechstKleinerer As Boolean, ByVal p_AusrichtungRefDkVertikal As Boolean, ByVal p_DkTypRefDk As Typ.Dachkonstruktion) As Controls.Dachkonstruktion
+    Private Function getDachkonstruktionLautPos(ByVal p_pos_cm As Single, ByVal p_naechstKleinerer As Boolean, ByVal p_AusrichtungRefDkVertikal As Boolean, ByVal p_DkTypRefDk As Galnelio.Typ.Dachkonstruktion) As Controls.Dachkonstruktion
 
         ' Stays Nothing when no member of type p_DkTypRefDk lies strictly on the requested side. A
         ' member exactly at p_pos_cm is never returned because both comparisons are strict.
@@ -118,7 +118,7 @@ Partial Public Class RoofElemente
     ''' <param name="p_ArtDerDachkonstruktion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function getDachkonstruktion(ByVal p_ArtDerDachkonstruktion As Typ.Dachkonstruktion) As List(Of Controls.Dachkonstruktion)
+    Public Function getDachkonstruktion(ByVal p_ArtDerDachkonstruktion As Galnelio.Typ.Dachkonstruktion) As List(Of Controls.Dachkonstruktion)
 
         ' Always returns a new list, and never Nothing. It is empty when m_ListeDachkonstruktion
         ' is Nothing or no member has the type.
@@ -173,7 +173,7 @@ Partial Public Class RoofElemente
     ''' <remarks></remarks>
     Private Sub GetDachkonstruktionBereich_cm(ByRef startRechtsUnten As Single, ByRef startLinksOben As Single)
         Dim n As Integer
-        Dim ard As Typ.Dachkonstruktion
+        Dim ard As Galnelio.Typ.Dachkonstruktion
 
         ' If the list is empty, both ByRef bounds keep the caller's values. Members are measured
         ' by the upper point on a PFETTENDACH roof and by the left point on a SPARRENDACH roof.
@@ -181,7 +181,7 @@ Partial Public Class RoofElemente
         For n = 0 To Me.ListeDachkonstruktion.Count - 1
             'oben Links ermitteln
             ard = Me.parentRoof.DachKonstruktion
-            If ard = Typ.Dachkonstruktion.PFETTENDACH Then
+            If ard = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                 'rechts unten
                 If n = 0 Then
                     ' The first member seeds both bounds. Example: a point of 50 with gesamtBreite
@@ -194,7 +194,7 @@ Partial Public Class RoofElemente
                     startLinksOben = Me.ListeDachkonstruktion.Item(n).getObererSchnittPunkt_cm
                 End If
 
-            ElseIf ard = Typ.Dachkonstruktion.SPARRENDACH Then
+            ElseIf ard = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                 If n = 0 Then
                     startRechtsUnten = Me.ListeDachkonstruktion.Item(n).getLinkerSchnittPunkt_cm + Me.gesamtBreite
                     startLinksOben = Me.ListeDachkonstruktion.Item(n).getLinkerSchnittPunkt_cm
@@ -290,11 +290,11 @@ Partial Public Class RoofElemente
             ' empty.
             Select Case Me.parentRoof.DachKonstruktion
 
-                Case Typ.Dachkonstruktion.SPARRENDACH
+                Case Galnelio.Typ.Dachkonstruktion.SPARRENDACH
                     nList = Me.getVertikaleDk(feld.LeftNachSchienenVerlaengerung_mm / 10, feld.RightNachSchienenVerlaengerung_mm / 10)
                     nList.Sort(New modDachzeichnung.DachKonstruktionSorterVonLinksNachRechts)
 
-                Case Typ.Dachkonstruktion.PFETTENDACH
+                Case Galnelio.Typ.Dachkonstruktion.PFETTENDACH
                     nList = Me.getHorizontaleDk(feld.TopNachSchienenVerlaengerung_mm / 10, feld.BottomNachSchienenVerlaengerung_mm / 10)
                     nList.Sort(New modDachzeichnung.DachKonstruktionSorterVonObenNachUnten)
             End Select
@@ -332,7 +332,7 @@ Partial Public Class RoofElemente
     Private Sub GetStartIDEndDachkonstruktionOfBereich(ByVal p_LeftTop_mm As Single, ByVal p_RightBottom_mm As Single, ByRef p_StartDK As Integer, ByRef p_EndDK As Integer)
 
         Dim list As List(Of Controls.Dachkonstruktion)
-        Dim refDkPfettendach As Typ.Dachkonstruktion
+        Dim refDkPfettendach As Galnelio.Typ.Dachkonstruktion
 
         list = New List(Of Controls.Dachkonstruktion)
 
@@ -342,11 +342,11 @@ Partial Public Class RoofElemente
         ' afterwards.
         RaiseEvent relevanteDachkonstruktion(refDkPfettendach)
 
-        If refDkPfettendach = Typ.Dachkonstruktion.PFETTENDACH Then
+        If refDkPfettendach = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
             list = Me.getHorizontaleDk(p_LeftTop_mm / 10, p_RightBottom_mm / 10)
-        ElseIf refDkPfettendach = Typ.Dachkonstruktion.SPARRENDACH Then
+        ElseIf refDkPfettendach = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
             list = Me.getVertikaleDk(p_LeftTop_mm / 10, p_RightBottom_mm / 10)
-        ElseIf refDkPfettendach = Typ.Dachkonstruktion.BLECHDACH Then
+        ElseIf refDkPfettendach = Galnelio.Typ.Dachkonstruktion.BLECHDACH Then
 
             ' A BLECHDACH roof uses vertical members, the same as SPARRENDACH. Any other roof type
             ' leaves the list empty.

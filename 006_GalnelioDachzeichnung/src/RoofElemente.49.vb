@@ -5,7 +5,7 @@ Imports System.Drawing.Drawing2D
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Events"

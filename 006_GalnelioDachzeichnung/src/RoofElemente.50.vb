@@ -3,7 +3,7 @@ Imports Galnelio.Typ
 Imports Galnelio.Zeichnung.Controls.Menue
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 #Region "Properties"
 #End Region

@@ -23,7 +23,6 @@ Partial Public Class RoofElemente
 #End Region
 
 #Region "Property"
-	Public Property ListePVModule() As List(Of PVModul)
 #End Region
 
 #Region "private Funktionen"

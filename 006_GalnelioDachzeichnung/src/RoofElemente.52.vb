@@ -19,7 +19,7 @@ Imports Galnelio.Actions
 
 #End Region
 
-Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLanguage 'Methoden und so, die in mehreren Klassen sonst vorkommen
+Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implements IControlMultiLanguage 'Methoden und so, die in mehreren Klassen sonst vorkommen
 
 #Region "Properties"
 
@@ -27,28 +27,23 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
     ''' Die darstellenden Dachobjekte der Statikliste
     ''' </summary>
     ''' <remarks></remarks>
-    Property ListePVModule As List(Of PVModul)
     ''' <summary>
     ''' Die Ueber- oder UnterKonstruktion.
     ''' </summary>
     ''' <remarks></remarks>
-    Property ListeDachkonstruktion As List(Of Controls.Dachkonstruktion)
     ''' <summary>
     ''' Darzustellende Schienen.
     ''' </summary>
     ''' <remarks></remarks>
-    Property ListeSchienen As List(Of Rail)
     ''' <summary>
     ''' Die Punkte an denen die Sparren, Pfetten oder Statikträger geschnitten werden.
     ''' </summary>
     ''' <remarks></remarks>
-    Property RafterPoints As List(Of RafterPoint)
 
     ''' <summary>
     ''' Auflistung der Störungsobjekte (Schornsteine, Dachfenster, Kamine...) die nicht bedeckt werden können.
     ''' </summary>
     ''' <remarks></remarks>
-    Property ListeStoerObjekte As List(Of Dachobjekt)
 
 #End Region
 
@@ -65,7 +60,7 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
     Private Function SchienenverlaengerMoeglich(ByVal p_refModul As PVModul, ByVal p_Richtung As Richtung) As Boolean
 
         Dim pathOfRailInLengthenDirection As GraphicsPath
-        Dim relevanteDK As Typ.Dachkonstruktion
+        Dim relevanteDK As Galnelio.Typ.Dachkonstruktion
         Dim extensionLeft_cm As Double
         Dim refDKLinks As Controls.Dachkonstruktion
         Dim extensionRight_cm As Double
@@ -113,7 +108,7 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
                 ' purlin roof only OBEN and UNTEN. Every other roof type returns False. The
                 ' branch uses Statik.Dachkonstruktion, while the event above is raised with
                 ' DachkonstruktionsTyp.
-                If parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     refDKLinks = getReferenzDachkonstruktion(p_refModul.Left, True, True, relevanteDK)
                     If refDKLinks Is Nothing Then
                         Return False
@@ -129,14 +124,14 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
                     ' The origin moves left by the extension and the width grows by the same
                     ' amount, so the module's right edge stays where it was.
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New PointF(CSng(p_refModul.Location.X - extensionLeft_cm), CSng(p_refModul.Location.Y)), New SizeF(CSng(p_refModul.sizeInMM.Width + extensionLeft_cm), CSng(p_refModul.sizeInMM.Height)))
-                ElseIf parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return False
                 Else
                     Return False
                 End If
 
             Case Richtung.RECHTS
-                If parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     refDKRechts = getReferenzDachkonstruktion(p_refModul.Right, False, True, relevanteDK)
                     If refDKRechts Is Nothing Then
                         Return False
@@ -150,16 +145,16 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
                     ' No shifted origin is passed here, unlike LINKS; only the width grows by
                     ' the extension.
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New SizeF(CSng(p_refModul.sizeInMM.Width + extensionRight_cm), CSng(p_refModul.sizeInMM.Height)))
-                ElseIf parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return False
                 Else
                     Return False
                 End If
 
             Case Richtung.OBEN
-                If parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return False
-                ElseIf parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     refDKOben = getReferenzDachkonstruktion(p_refModul.Top, True, False, relevanteDK)
                     If refDKOben Is Nothing Then
                         Return False
@@ -176,9 +171,9 @@ Partial Public Class RoofElemente : Inherits Panel : Implements IControlMultiLan
                 End If
 
             Case Richtung.UNTEN
-                If parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return False
-                ElseIf parentRoof.Statik.Dachkonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     refDKUnten = getReferenzDachkonstruktion(p_refModul.Top, False, False, relevanteDK)
                     If refDKUnten Is Nothing Then
                         Return False

@@ -336,7 +336,7 @@ Partial Public Class RoofElemente
     ''' <param name="p_refPVM">Das Referenzmodul von welchem aus in p_Richtung gesucht wird, und das daher nicht zu den Ergebnismodulen gehört.</param>
     ''' <param name="p_ListePVModule">Liste aller zu berücksichtigenden Module (inklusive p_refPVM).</param>
     ''' <returns>Das nächste gefundene Modul.</returns>
-    Public Shared Function getPVModulLautRichtungVonReferenzModul(ByVal p_Richtung As Typ.Richtung, ByVal p_refPVM As Controls.PVModul, ByVal p_ListePVModule As List(Of Controls.PVModul)) As Controls.PVModul
+    Public Shared Function getPVModulLautRichtungVonReferenzModul(ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_refPVM As Controls.PVModul, ByVal p_ListePVModule As List(Of Controls.PVModul)) As Controls.PVModul
 
         ' inkorrekte Aufrufe abfangen
         If p_Richtung Is Nothing Then Return Nothing

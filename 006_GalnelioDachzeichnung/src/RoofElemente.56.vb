@@ -2,7 +2,7 @@ Imports System.Runtime.CompilerServices
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Properties"

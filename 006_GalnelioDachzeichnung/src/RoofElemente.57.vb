@@ -9,7 +9,7 @@ Imports Galnelio.Dachzeichnung.Interface
 #End Region ' Imports
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 

@@ -14,7 +14,7 @@ Imports Galnelio.Zeichnung.Controls
 #End Region ' Imports
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Event declarations"

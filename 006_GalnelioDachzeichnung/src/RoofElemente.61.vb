@@ -2,7 +2,7 @@ Imports Galnelio.Sprache
 Imports Galnelio.Statik
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 

@@ -2,7 +2,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Dachzeichnung.Helpers
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
     '#Region "Allgemeine Felder"

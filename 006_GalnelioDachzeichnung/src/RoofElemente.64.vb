@@ -2,7 +2,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-	Inherits Panel
+	Inherits System.Windows.Forms.Panel
 	Implements IControlMultiLanguage
 
 #Region "Grenzbereich"
@@ -10,7 +10,6 @@ Partial Public Class RoofElemente
 	''' <summary>
 	''' Liste vom Typ Störobjekt
 	''' </summary>
-	Public Property ListeStoerObjekte As List(Of Dachobjekt)
 
 #End Region
 

@@ -2,7 +2,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports System.Drawing.Drawing2D
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Events"

@@ -4,7 +4,7 @@ Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     'Events
     ''' <summary>
     ''' Führt eine Distanzkontrolle zwischen Elementen durch. Aus DIeser Funktion werden die events
@@ -93,7 +93,7 @@ Partial Public Class RoofElemente
         ' list still sees its old contents.
         ListeModulFelder = New List(Of Controls.ModulField)
         ListeSchienen = New List(Of Controls.Rail)
-        RafterPoints = New List(Of RafterPoint)
+        RafterPoints = New List(Of Controls.RafterPoint)
         listeQuerlattung = New List(Of Controls.Dachkonstruktion)
         ListeBuegel = New List(Of Controls.Buegel)
         ListeVerblechungen = New List(Of Controls.Verblechung)

@@ -5,7 +5,7 @@ Imports Galnelio.Dachzeichnung.Helper
 Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Dachzeichnung.Data
 
-Partial Public Class RoofElemente : Inherits Panel : Implements Galnelio.Sprache.IControlMultiLanguage
+Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implements Galnelio.Sprache.IControlMultiLanguage
 
     Private Sub AddModulQuerformatVollItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -218,7 +218,7 @@ Partial Public Class RoofElemente : Inherits Panel : Implements Galnelio.Sprache
     ''' <summary>
     ''' parentRoof must be set, because its module size and element data are read.
     ''' </summary>
-    Private Function erzeugeModulAnLocationUndPosition(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_position_LinksOben_mm As Point, ByVal p_HoeheZ_m As Decimal) As PVModul
+    Private Function erzeugeModulAnLocationUndPosition(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_position_LinksOben_mm As Point, ByVal p_HoeheZ_m As Decimal) As Controls.PVModul
 
         Dim GapX_mm As Decimal = Me.ZoomFaktor
         Dim GapY_mm As Decimal = Me.ZoomFaktor
@@ -237,7 +237,7 @@ Partial Public Class RoofElemente : Inherits Panel : Implements Galnelio.Sprache
                                                    CInt(p_position_LinksOben_mm.Y - GapSize * 10 / CSng(2 * GapY_mm))) 'in Pixel
 
         Dim groesse_px As New Size(CInt(groesseNormalHochkant_cm.Width * GapX_mm / 10), CInt(groesseNormalHochkant_cm.Height * GapY_mm / 10))
-        Dim r_PVModul As New PVModul(Me, createPVModulColor(groesse_px), AddressOf AddModulNachReferenzModul _
+        Dim r_PVModul As New Controls.PVModul(Me, createPVModulColor(groesse_px), AddressOf AddModulNachReferenzModul _
                                                 , groesseNormalHochkant_cm, Location, abstand_als_Rueckgabewert, LocationNormal_px, p_IstHochkant _
                                                 , -1, -1, -1, Nothing, -1, p_HoeheZ_m, parentRoof.getDachelemente.getModulTypName, getAzimuth())
         Return r_PVModul

@@ -13,7 +13,7 @@ Imports Galnelio.Typ.AusrichtungenAbstaende
 ''' Hier können Objekte gezeichnet werden, die noch nicht in der Liste Solarmodul oder in der Liste Geraet sind
 ''' </summary>
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Events"
@@ -39,13 +39,13 @@ Partial Public Class RoofElemente
         End If
     End Sub
 
-    Private Sub AddModuleInMaximaleanbauBareRichtung(ByVal p_pvmoduleList As List(Of PVModul), ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anzahlSpaltenOderReihen As Integer)
+    Private Sub AddModuleInMaximaleanbauBareRichtung(ByVal p_pvmoduleList As List(Of Controls.PVModul), ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anzahlSpaltenOderReihen As Integer)
         Dim l_Dachzeichnung = New Dachzeichnung.Data.Dachzeichnung
         l_Dachzeichnung = toDatenDachzeichnung(l_Dachzeichnung, True, False)
         ' The snapshot for undo is saved before any module is added in this direction.
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Typ.ArbeitsSchritte.MODUL_PLATZIEREN, l_Dachzeichnung)
 
-        For Each mod_ As PVModul In p_pvmoduleList
+        For Each mod_ As Controls.PVModul In p_pvmoduleList
             AddModulNachReferenzModul(mod_, p_anzahlSpaltenOderReihen, p_richtung)
         Next
     End Sub
@@ -66,7 +66,7 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Bei allen PV Modulen, die nebeneinander liegen, wird so weit wie möglich versucht, Module anzubauen
     ''' </summary>
-    Private Sub AddModuleInMaximaleanbauBareRichtung(ByVal p_pvmoduleList As List(Of PVModul))
+    Private Sub AddModuleInMaximaleanbauBareRichtung(ByVal p_pvmoduleList As List(Of Controls.PVModul))
         Dim anzLinks = 0
         Dim anzOben = 0
         Dim anzRechts = 0
@@ -77,7 +77,7 @@ Partial Public Class RoofElemente
         Dim letzteSpalte = getAnzahlSpaltenModule(p_pvmoduleList)
         Dim letzteReihe = getAnzahlZeilenModule(p_pvmoduleList)
 
-        For Each pvmod As PVModul In p_pvmoduleList
+        For Each pvmod As Controls.PVModul In p_pvmoduleList
             ' Each module is probed one step in all four directions; the sums rate each
             ' direction by how many modules fit.
             anzLinks = anzLinks + AddModulNachReferenzModul(pvmod, 1, Galnelio.Typ.Richtung.LINKS)
@@ -157,7 +157,7 @@ Partial Public Class RoofElemente
         Dim l_ReihenVersatz As Integer
         Dim l_Spalte As Integer
         Dim l_Reihe As Integer
-        Dim l_Module As PVModul
+        Dim l_Module As Controls.PVModul
         Dim l_Control As RoofElemente
         Dim l_Location As Point
         Dim l_TestGraphics As Drawing.Graphics
@@ -278,7 +278,7 @@ Partial Public Class RoofElemente
                     berechneAktuelleReiheBeiModulplatzierung(l_ReihenAbstand_MM, l_ReihenVersatz, l_ReihenOffset, l_Reihe, False, Nothing)
 
                     l_Control = Me
-                    l_Module = New PVModul(l_Control, _
+                    l_Module = New Controls.PVModul(l_Control, _
                                            New Drawing.Size(CInt(l_ModulGroesseXY_MM.Width / 10 * l_Breite_Multfaktor), CInt(l_ModulGroesseXY_MM.Height / 10 * l_Hoehe_Multfaktor)), _
                                            AddressOf AddModulNachReferenzModul, p_IstHochkant, -1, -1, -1, Nothing, -1, m_ModulHoeheZ_m, 0, 0)
 

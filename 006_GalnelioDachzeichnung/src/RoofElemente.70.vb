@@ -5,7 +5,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Dachzeichnung.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Definitionen..."

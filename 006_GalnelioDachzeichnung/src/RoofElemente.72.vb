@@ -6,7 +6,7 @@ Imports Galnelio.Interface
 Imports Galnelio.Helper
 Imports Galnelio.Sprache
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Events"
@@ -29,7 +29,7 @@ Partial Public Class RoofElemente
     End Sub
 
 #Region "Modulraster einrichten"
-    Public Sub ModulRaster(p_datendachzeichen As Data.Dachzeichnung, Optional p_stoppen As Boolean = False, Optional ByRef p_Modul As PVModul = Nothing)
+    Public Sub ModulRaster(p_datendachzeichen As Data.Dachzeichnung, Optional p_stoppen As Boolean = False, Optional ByRef p_Modul As Controls.PVModul = Nothing)
         Dim i As Integer
 
         If p_stoppen Then
@@ -72,7 +72,7 @@ Partial Public Class RoofElemente
 
             ' A new module holds copies of position, data and size, so moving the grid base never
             ' moves the selected module itself.
-            Me.m_ModulRasterBasisModul = New PVModul
+            Me.m_ModulRasterBasisModul = New Controls.PVModul
             Me.m_ModulRasterBasisModul.positionInMM = p_Modul.positionInMM
             Me.m_ModulRasterBasisModul.Moduldaten = p_Modul.Moduldaten
             Me.m_ModulRasterBasisModul.sizeInMM = p_Modul.sizeInMM

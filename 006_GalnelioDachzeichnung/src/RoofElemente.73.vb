@@ -1,7 +1,7 @@
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Variable für das Erzeugen von Reference Moduls"
@@ -183,7 +183,7 @@ Partial Public Class RoofElemente
     ''' Adds modules beside every selected module in one direction. The busy notice is raised only
     ''' after the checks for an empty list or an empty selection have passed.
     ''' </summary>
-    Private Function AddModul(p_richtung As Galnelio.Typ.Richtung, p_anZahlAnzubauenderModule As Integer) As Integer
+    Private Overloads Function AddModul(p_richtung As Galnelio.Typ.Richtung, p_anZahlAnzubauenderModule As Integer) As Integer
         Dim undoRedo As Data.Dachzeichnung
         Dim anbauen As Boolean
         Dim moduleNumber As Integer

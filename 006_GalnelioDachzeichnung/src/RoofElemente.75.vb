@@ -6,7 +6,7 @@ Imports Galnelio.Typ
 Imports Galnelio.Verschattung
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Deklaration"

@@ -4,7 +4,7 @@ Imports Galnelio.Verschattung
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Strangverschaltung"

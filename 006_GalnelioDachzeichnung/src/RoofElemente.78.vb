@@ -2,7 +2,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Helper
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
     ''' <summary>

@@ -5,7 +5,7 @@ Imports Galnelio.Dachzeichnung.Shapes.PolygonShape
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Attributes *************************"

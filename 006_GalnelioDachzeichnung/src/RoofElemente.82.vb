@@ -7,7 +7,7 @@ Imports Galnelio.Dachzeichnung.enumGrabMode
 Imports Galnelio.[Interface]
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "Funktionen"

@@ -11,7 +11,7 @@ Imports Galnelio.Helper
 Imports Galnelio.Verschattung
 
 Partial Public Class RoofElemente
-	Inherits Panel
+	Inherits System.Windows.Forms.Panel
 	Implements IControlMultiLanguage
 
 

@@ -4,11 +4,10 @@ Imports Galnelio.Dachzeichnung.Controls.Kabel
 Imports Galnelio.Sprache
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 
-    Public Property listeKabel As List(Of Kabel)
 
 
     ''' <summary>

@@ -3,7 +3,7 @@ Option Infer On
 Imports Galnelio.Dachzeichnung.Controls
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Member"

@@ -9,7 +9,7 @@ Imports Galnelio.ClsGlobalVariablen
 #End Region
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Properties"

@@ -13,9 +13,6 @@ Partial Public Class RoofElemente
 #Region "Properties"
 
 
-    Public Property ListePVModule As List(Of Controls.PVModul)
-    Public Property listeAnschlussDosenPVModul As List(Of Controls.AnschlussDosePVModul)
-    Public Property listeKabel As List(Of Controls.Kabel)
 #End Region
 
 #Region "umDrehenDerFortlaufendenNummer"

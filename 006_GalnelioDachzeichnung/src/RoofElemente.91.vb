@@ -7,9 +7,6 @@ Partial Public Class RoofElemente
 #Region "Parent"
 #End Region
 
-    Public Property ListePVModule As List(Of PVModul)
-    Public Property listeAnschlussDosenPVModul As List(Of AnschlussDosePVModul)
-    Public Property listeKabel As List(Of Kabel)
 
     ''' <summary>
     ''' Finishes the cable being drawn at the box under the mouse. The cable is only finished if a

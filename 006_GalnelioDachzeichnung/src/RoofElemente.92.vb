@@ -3,7 +3,7 @@ Imports Galnelio.Dachzeichnung.UserRoofComplete
 Imports Galnelio.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "Kabel zeichnen & löschen"

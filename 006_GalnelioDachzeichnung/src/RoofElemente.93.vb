@@ -11,7 +11,7 @@ Imports Galnelio.Verschattung
 #End Region
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
 #Region " Klassse RoofElemente_New "
 

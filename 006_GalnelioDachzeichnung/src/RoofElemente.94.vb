@@ -13,26 +13,26 @@ Partial Public Class RoofElemente
 
 #Region "Eigenschaften"
 
-    Public Sub selectiertesKabelLoeschen(p_kabel As Kabel, p_wurdeDieKabelManuellGeloescht As Boolean)
+    Public Sub selectiertesKabelLoeschen(p_kabel As Controls.Kabel, p_wurdeDieKabelManuellGeloescht As Boolean)
         'das übergebe kabel soll aus der listeKabel entfernt werden 
-        Dim zuLoeschendeKabel As List(Of Kabel)
+        Dim zuLoeschendeKabel As List(Of Controls.Kabel)
 
         ' Raised before anything changes, so listeners receive the cable and socket lists in
         ' their state before the deletion.
         RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelLoeschen, Me.listeKabel, Me.listeAnschlussDosenPVModul, p_kabel)
 
-        zuLoeschendeKabel = New List(Of Kabel)
+        zuLoeschendeKabel = New List(Of Controls.Kabel)
 
         ' Matches are collected first and removed afterwards. Removing from listeKabel inside
         ' this For Each would make the enumerator throw. Every cable with the same KabelID
         ' goes, not only the instance passed in.
-        For Each aktKabel As Kabel In Me.listeKabel
+        For Each aktKabel As Controls.Kabel In Me.listeKabel
             If aktKabel.KabelID = p_kabel.KabelID Then
                 zuLoeschendeKabel.Add(aktKabel)
             End If
         Next
 
-        For Each loeschKabel As Kabel In zuLoeschendeKabel
+        For Each loeschKabel As Controls.Kabel In zuLoeschendeKabel
             ' Connection sockets still naming the removed cable are reset to -1, so no socket
             ' keeps pointing at a cable that is gone.
             For Each dose As AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
@@ -57,7 +57,7 @@ Partial Public Class RoofElemente
 
     Public Function getAnzahlBenutzerDefinierteKabel() As Integer
         Dim anzahl As Integer = 0
-        For Each aktKabel As Kabel In listeKabel
+        For Each aktKabel As Controls.Kabel In listeKabel
             If aktKabel.AnlegeArtDesKabels = enumAnlegeArtDesKabels.Benutzerdefiniert Then
                 anzahl += 1
             End If
@@ -67,7 +67,7 @@ Partial Public Class RoofElemente
 
     Public Function getAnzahlAutomatischErzeugteKabel() As Integer
         Dim anzahl As Integer = 0
-        For Each aktKabel As Kabel In listeKabel
+        For Each aktKabel As Controls.Kabel In listeKabel
             If aktKabel.AnlegeArtDesKabels = enumAnlegeArtDesKabels.Automatisch Then
                 anzahl += 1
             End If
@@ -77,7 +77,7 @@ Partial Public Class RoofElemente
 
     Public Function getAnzahlSelectierterKabel() As Integer
         Dim anzahl As Integer = 0
-        For Each aktKabel As Kabel In listeKabel
+        For Each aktKabel As Controls.Kabel In listeKabel
             If aktKabel.Selected Then
                 anzahl += 1
             End If
@@ -85,7 +85,7 @@ Partial Public Class RoofElemente
         Return anzahl
     End Function
 
-    Public Function getaktuelleAuslegungsRichtungDerSelektiertenKabel(p_listeKabel As List(Of Kabel)) As Galnelio.Typ.Richtung
+    Public Function getaktuelleAuslegungsRichtungDerSelektiertenKabel(p_listeKabel As List(Of Controls.Kabel)) As Galnelio.Typ.Richtung
         Dim richtung As Galnelio.Typ.Richtung = Galnelio.Typ.Richtung.UNBEKANNT
 
         ' Reads the first entry of ListePVModule, so at least one module must exist. The
@@ -96,7 +96,7 @@ Partial Public Class RoofElemente
             If Galnelio.Typ.Base.Equals(auslegungsRichtungStrangverschaltung, Galnelio.Typ.Richtung.UNTEN) Then
                 Dim anzahlObenNachUnten As Integer = 0
                 Dim anzahlUntenNachOben As Integer = 0
-                For Each aktKabel As Kabel In p_listeKabel
+                For Each aktKabel As Controls.Kabel In p_listeKabel
                     If aktKabel.FormDesKabels = enumFormDesKabels.BogenObenNachUntenLinks OrElse aktKabel.FormDesKabels = enumFormDesKabels.BogenObenNachUntenRechts Then
                         anzahlObenNachUnten += 1
                     End If
@@ -112,7 +112,7 @@ Partial Public Class RoofElemente
             Else
                 Dim anzahlBogen As Integer = 0
                 Dim anzahlLinie As Integer = 0
-                For Each aktKabel As Kabel In p_listeKabel
+                For Each aktKabel As Controls.Kabel In p_listeKabel
                     If aktKabel.FormDesKabels = enumFormDesKabels.Linie Then
                         anzahlLinie += 1
                     End If
@@ -129,7 +129,7 @@ Partial Public Class RoofElemente
         ElseIf Galnelio.Typ.Base.Equals(auslegungsRichtungStrangverschaltung, Galnelio.Typ.Richtung.UNTEN) Then
             Dim anzahlUntenNachOben As Integer = 0
             Dim anzahlLinie As Integer = 0
-            For Each aktKabel As Kabel In p_listeKabel
+            For Each aktKabel As Controls.Kabel In p_listeKabel
                 If aktKabel.FormDesKabels = enumFormDesKabels.Linie Then
                     anzahlLinie += 1
                 End If
@@ -147,7 +147,7 @@ Partial Public Class RoofElemente
         Else
             Dim anzahlLinks As Integer = 0
             Dim anzahlRechts As Integer = 0
-            For Each aktKabel As Kabel In p_listeKabel
+            For Each aktKabel As Controls.Kabel In p_listeKabel
                 If aktKabel.FormDesKabels = enumFormDesKabels.BogenObenNachUntenLinks Then
                     anzahlLinks += 1
                 End If
@@ -165,7 +165,7 @@ Partial Public Class RoofElemente
         Return richtung
     End Function
 
-    Public Function getaktuelleAuslegungsRichtungVerkabeltenReihe(p_listeKabel As List(Of Kabel)) As Galnelio.Typ.Richtung
+    Public Function getaktuelleAuslegungsRichtungVerkabeltenReihe(p_listeKabel As List(Of Controls.Kabel)) As Galnelio.Typ.Richtung
         Dim richtung As Galnelio.Typ.Richtung = Galnelio.Typ.Richtung.UNBEKANNT
 
         ' Two-stage vote that also needs at least one entry in ListePVModule. The group totals
@@ -178,7 +178,7 @@ Partial Public Class RoofElemente
             Dim anzahlLinie As Integer = 0
             Dim anzahlObenNachUnten As Integer = 0
             Dim anzahlUntenNachOben As Integer = 0
-            For Each aktKabel As Kabel In p_listeKabel
+            For Each aktKabel As Controls.Kabel In p_listeKabel
                 If aktKabel.FormDesKabels = enumFormDesKabels.Linie Then
                     anzahlLinie += 1
                 End If
@@ -208,7 +208,7 @@ Partial Public Class RoofElemente
             Dim anzahlRechts As Integer = 0
             Dim anzahlUntenNachOben As Integer = 0
             Dim anzahlLinie As Integer = 0
-            For Each aktKabel As Kabel In p_listeKabel
+            For Each aktKabel As Controls.Kabel In p_listeKabel
                 If aktKabel.FormDesKabels = enumFormDesKabels.BogenObenNachUntenLinks Then
                     anzahlLinks += 1
                 End If
@@ -240,15 +240,15 @@ Partial Public Class RoofElemente
         Return richtung
     End Function
 
-    Public Function getSelectedKabel() As List(Of Kabel)
-        Dim ergebnis As New List(Of Kabel)
+    Public Function getSelectedKabel() As List(Of Controls.Kabel)
+        Dim ergebnis As New List(Of Controls.Kabel)
         ' Returns a new list even when listeKabel is Nothing, so callers can add to or clear
         ' the result without touching listeKabel. The cable objects themselves are shared. The
         ' counting functions above do not check for Nothing.
         If listeKabel Is Nothing Then
             Return ergebnis
         End If
-        For Each aktKabel As Kabel In listeKabel
+        For Each aktKabel As Controls.Kabel In listeKabel
             If aktKabel.Selected Then
                 ergebnis.Add(aktKabel)
             End If

@@ -212,7 +212,7 @@ Partial Public Class RoofElemente
         Dim tmp_return As New List(Of Galnelio.Verschattung.IShady)
         If ListeStoerObjekte IsNot Nothing AndAlso ListeStoerObjekte.Count > 0 Then
             Dim tmp_Objekt As IShady = Nothing
-            For Each Objekt As Dachobjekt In ListeStoerObjekte
+            For Each Objekt As Controls.Dachobjekt In ListeStoerObjekte
                 ' Obstacles whose data is a triangle or a Viereck add no shading object. All
                 ' others are added, together with their further shady objects.
                 If TypeOf Objekt.getData(False) Is DreieckGleichschenkling Then
@@ -249,7 +249,7 @@ Partial Public Class RoofElemente
             If Me.ListePVModule Is Nothing OrElse Me.ListePVModule.Count <= 0 Then
                 If Not ListeModulFelder Is Nothing Then ListeModulFelder.Clear()
             End If
-            For Each cntMdl As ModulField In ListeModulFelder
+            For Each cntMdl As Controls.ModulField In ListeModulFelder
                 Dim dechtAbmessung_m As Decimal = rd.Gestellsystem.ModulAbmessungEffektiv_m(cntMdl.IstHochformat).Height
                 Dim horizontalAbstand_m As Decimal = rd.Gestellsystem.VertikalAbstand_m(cntMdl.IstHochformat)
 

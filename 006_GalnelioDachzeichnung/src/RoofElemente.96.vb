@@ -8,7 +8,7 @@ Imports System.Drawing.Drawing2D
 Imports Galnelio.Helper
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     ''' <summary>

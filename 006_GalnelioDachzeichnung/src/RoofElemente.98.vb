@@ -7,7 +7,7 @@ Imports Galnelio.Sprache
 Imports Galnelio.Typ
 Imports Galnelio.Verschattung
 Partial Public Class RoofElemente
- Inherits Panel
+ Inherits System.Windows.Forms.Panel
  Implements IControlMultiLanguage
 
  ''' <summary>
@@ -360,10 +360,6 @@ Partial Public Class RoofElemente
    DirectCast(e, Controls.Item).Enabled = value
  End Sub
 
- <MethodImpl(MethodImplOptions.NoInlining)>
- Friend Shared Function GetRoofpointCount(e As Object) As Integer
-   Return DirectCast(e, List(Of Controls.Roofpoint)).Count
- End Function
 
  <MethodImpl(MethodImplOptions.NoInlining)>
  Friend Shared Function GetAllowDachVerformung(e As Object) As Boolean

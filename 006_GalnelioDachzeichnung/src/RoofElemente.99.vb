@@ -7,7 +7,7 @@ Imports Galnelio.Typ
 #End Region 'Imports
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
 #Region "Hilfsfunktionen"
 

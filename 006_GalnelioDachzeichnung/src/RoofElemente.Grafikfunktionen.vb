@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Sprache.IControlMultiLanguage
 
 #Region "InternalFunctions"

@@ -3,7 +3,7 @@ Imports Galnelio.Dachzeichnung.Data.Kabel
 Imports System.Drawing.Drawing2D
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
 
     'Variablen Kabel
 

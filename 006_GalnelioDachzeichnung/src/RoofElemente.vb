@@ -13,7 +13,7 @@ Imports Galnelio.Dachzeichnung.Data
 #End Region
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
 #Region "delegate"
@@ -169,7 +169,7 @@ Partial Public Class RoofElemente
     Private m_auslegungsRichtungStrangverschaltung As Richtung
     Public strangVerschaltungSonderMakierungMehrerePVModule As Boolean
     Private m_tempKabel As Controls.Kabel
-    Private listeModuleFuerMehrfachTauschVonModulenInStrangverschaltung As List(Of PVModul)
+    Private listeModuleFuerMehrfachTauschVonModulenInStrangverschaltung As List(Of Controls.PVModul)
     Private listeWRundStrangNummerGetauschteModuleStrangverschaltung As List(Of String)
     Private m_sortDicVerteilungStrangverschaltung As SortedDictionary(Of String, List(Of Controls.PVModul))
 
@@ -177,7 +177,7 @@ Partial Public Class RoofElemente
     Private m_zoomCounts As Integer
 
     Private m_zwischenablageDachobjekt As Controls.Dachobjekt
-    Private m_listSelektiertePVModuleDieKopiertWerdenSollen As List(Of PVModul)
+    Private m_listSelektiertePVModuleDieKopiertWerdenSollen As List(Of Controls.PVModul)
     ''' <summary>
     ''' The same WithEvents rule applies: replacing the tooltip instance rebinds its
     ''' Handles-bound handlers.
@@ -207,7 +207,7 @@ Partial Public Class RoofElemente
     Private m_MousePositionOnRoof As Point
 
     Private m_VerschiebensModus As enumVerschiebungsModus
-    Private m_ModulRasterBasisModul As PVModul
+    Private m_ModulRasterBasisModul As Controls.PVModul
     Private m_ModulRasterAktiv As Boolean
     Private m_modulPositionierungsRasterAktiv As Boolean
     Private m_SnapInModulfeldRaster As Boolean
@@ -285,19 +285,21 @@ Partial Public Class RoofElemente
     Private m_listeStrangverschaltungWechelrichterBezeichnungen As List(Of BezeichnungWechselrichterUndStrang)
     Private m_listeStrangverschaltungStrangBezeichnungen As List(Of BezeichnungWechselrichterUndStrang)
 
-    Private listeSelectiereAnschlussDosen As List(Of AnschlussDosePVModul)
+    Private listeSelectiereAnschlussDosen As List(Of Controls.AnschlussDosePVModul)
 
     Private m_arrSchatten As List(Of Data.Shadow)
     Private m_VerschattungsLegendeTitle As String
     Private m_VerschattungsLegendeTime As String
 
     ''' <summary>
-    ''' Keys values for keys are Win32 virtual-key codes, so a Keys member can be passed
-    ''' straight through. The key state is read from the system at call time, independently of
-    ''' the window's message queue.
+    ''' Returns -1 while the Shift, Ctrl or Alt key (left, right or either) or the mouse button
+    ''' is held, else 0. WinForms gives no state for other keys, so they read as 0.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="GetAsyncKeyState", CharSet:=System.Runtime.InteropServices.CharSet.Auto, SetLastError:=True)>
     Public Shared Function GetAsyncKeyState(ByVal nVirtKey As Keys) As IntPtr
+        Dim modifier As Keys = If(nVirtKey = Keys.ShiftKey OrElse nVirtKey = Keys.LShiftKey OrElse nVirtKey = Keys.RShiftKey, Keys.Shift, If(nVirtKey = Keys.ControlKey OrElse nVirtKey = Keys.LControlKey OrElse nVirtKey = Keys.RControlKey, Keys.Control, If(nVirtKey = Keys.Menu OrElse nVirtKey = Keys.LMenu OrElse nVirtKey = Keys.RMenu, Keys.Alt, Keys.None)))
+        Dim button As MouseButtons = If(nVirtKey = Keys.LButton, MouseButtons.Left, If(nVirtKey = Keys.RButton, MouseButtons.Right, If(nVirtKey = Keys.MButton, MouseButtons.Middle, MouseButtons.None)))
+        If (modifier <> Keys.None AndAlso (Control.ModifierKeys And modifier) = modifier) OrElse (button <> MouseButtons.None AndAlso (Control.MouseButtons And button) = button) Then Return New IntPtr(-1)
+        Return IntPtr.Zero
     End Function
 
     Public Sub setLanguage() Implements Sprache.IControlMultiLanguage.setLanguage

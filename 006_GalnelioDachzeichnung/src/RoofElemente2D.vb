@@ -1,7 +1,7 @@
 Imports Galnelio.Statik
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements Galnelio.Sprache.IControlMultiLanguage
 
     ' Zeichnet Calnovian

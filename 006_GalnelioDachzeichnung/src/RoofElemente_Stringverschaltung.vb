@@ -5,7 +5,7 @@ Imports Galnelio.Interface
 Imports Galnelio.Typ
 
 Partial Public Class RoofElemente
-    Inherits Panel
+    Inherits System.Windows.Forms.Panel
     Implements IControlMultiLanguage
 
     Public Function getNummerWechselrichterAusListe(ByVal p_WRBez As String) As Integer

@@ -4,8 +4,8 @@ Partial Public Class UserRoofComplete
     Inherits System.Windows.Forms.UserControl
 
     Private Sub RoofFrame_LostFocus(sender As Object, e As System.EventArgs)
-        ' Arrow keys can move focus away from RoofFrame. If one is held or was pressed since the
-        ' last query (nonzero result), focus is taken back and an empty key is sent.
+        ' Arrow keys can move focus away from RoofFrame. If one is held (nonzero result), focus
+        ' is taken back and an empty key is sent.
         If RoofElemente.GetAsyncKeyState(Keys.Up) <> 0 Then
             RoofFrame.Focus()
             tasteSenden("")

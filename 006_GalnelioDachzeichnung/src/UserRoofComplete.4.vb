@@ -117,11 +117,11 @@ Partial Public Class UserRoofComplete
     ''' DatenZeichnung is Nothing, and unlike the colour properties and Dachart they do not
     ''' repaint.
     ''' </summary>
-    Public Overloads Property DachKonstruktion() As Dachkonstruktion
+    Public Overloads Property DachKonstruktion() As Galnelio.Typ.Dachkonstruktion
         Get
             Return Me.DatenZeichnung.DachKonstruktion
         End Get
-        Set(ByVal value As Dachkonstruktion)
+        Set(ByVal value As Galnelio.Typ.Dachkonstruktion)
             Me.DatenZeichnung.DachKonstruktion = value
         End Set
     End Property

@@ -104,11 +104,11 @@ Partial Public Class UserRoofComplete
 
 #Region "Modulhöhe"
 
-    Public Property farbEinstellung() As Controls.Farbeinstellungen
+    Public Property farbEinstellung() As Farbeinstellungen
         Get
             Return Me.m_farbeinstellung
         End Get
-        Set(ByVal value As Controls.Farbeinstellungen)
+        Set(ByVal value As Farbeinstellungen)
             Me.m_farbeinstellung = value
             ' Refresh repaints at once, so the new colours appear immediately.
             Me.Refresh()

@@ -92,10 +92,9 @@ Partial Public Class UserRoofComplete
     End Sub
 
     ''' <summary>
-    ''' Shadows the inherited Dock so it can implement IControlMultiLanguage.Dock; it only
-    ''' passes through to the base property.
+    ''' Shadows the inherited Dock; it only passes through to the base property.
     ''' </summary>
-    Public Shadows Property Dock As Windows.Forms.DockStyle Implements IControlMultiLanguage.Dock
+    Public Shadows Property Dock As Windows.Forms.DockStyle
         Get
             Return MyBase.Dock
         End Get

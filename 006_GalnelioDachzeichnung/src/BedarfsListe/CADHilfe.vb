@@ -179,7 +179,7 @@ Namespace Global.Galnelio.Zeichnung.Controls.Menue
                <System.ComponentModel.Browsable(True)> _
                <System.ComponentModel.Category("Galnelio")> _
                <System.ComponentModel.Description("Der TextKey")> _
-        Public Property TextKey() As String
+        Public Property TextKey() As String Implements Galnelio.Sprache.IControlMultiLanguage.TextKey
             Get
                 Return m_textKey
             End Get

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Namespace Controls
 
     Public MustInherit Class BasisEinheit
-        Implements [Interface].IGeneratorEinheit
+        Implements IGeneratorEinheit
         Private m_ID As Int32
 
 #Region "Attribute"
@@ -65,7 +65,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property PV_Module As IList(Of PVModul) Implements [Interface].IGeneratorEinheit.PV_Module
+        Public ReadOnly Property PV_Module As IList(Of PVModul) Implements IGeneratorEinheit.PV_Module
             Get
                 ' Only this getter replaces Nothing with an empty list; the edge properties read
                 ' the field directly.
@@ -104,7 +104,7 @@ Namespace Controls
         ''' zusammen hängend. Unterschiedliche Listen können trotzdem zusammenhängende Module enthalten.
         ''' für welche die Einheit erzeugt wurde.
         ''' </summary>
-        Public ReadOnly Property ZusammengehoerigeElemente As IList(Of IList(Of PVModul)) Implements [Interface].IGeneratorEinheit.ZusammengehoerigeElemente
+        Public ReadOnly Property ZusammengehoerigeElemente As IList(Of IList(Of PVModul)) Implements IGeneratorEinheit.ZusammengehoerigeElemente
             Get
                 If (m_zusammenhaengendeElemente Is Nothing) Then
                     m_zusammenhaengendeElemente = New List(Of IList(Of PVModul))
@@ -144,7 +144,7 @@ Namespace Controls
         End Sub
 
 
-        Public ReadOnly Property Height_cm As Single Implements [Interface].IGeneratorEinheit.Height_cm
+        Public ReadOnly Property Height_cm As Single Implements IGeneratorEinheit.Height_cm
             Get
                 ' Top is the smaller value. Example: modules spanning 20 to 120 and 130 to 230
                 ' give a height of 210.
@@ -152,7 +152,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property Width_cm As Single Implements [Interface].IGeneratorEinheit.Width_cm
+        Public ReadOnly Property Width_cm As Single Implements IGeneratorEinheit.Width_cm
             Get
                 ' Example: modules spanning 0 to 100 and 120 to 220 give a width of 220.
                 Return Me.Right_cm - Me.Left_cm
@@ -196,13 +196,13 @@ Namespace Controls
 
 #Region "Interface Implementierung"
 
-        Public Overridable Sub NachEinlesenAufrufen(ByVal pvmodule As System.Collections.Generic.IEnumerable(Of PVModul)) Implements [Interface].IGeneratorEinheit.NachEinlesenAufrufen
+        Public Overridable Sub NachEinlesenAufrufen(ByVal pvmodule As System.Collections.Generic.IEnumerable(Of PVModul)) Implements IGeneratorEinheit.NachEinlesenAufrufen
             ' The base version only marks the unit as initialised.
             m_ObjekteInitialisiert = True
         End Sub
 
 
-        Public MustOverride ReadOnly Property Eckpunkte_cm As System.Drawing.PointF() Implements [Interface].IGeneratorEinheit.Eckpunkte_cm
+        Public MustOverride ReadOnly Property Eckpunkte_cm As System.Drawing.PointF() Implements IGeneratorEinheit.Eckpunkte_cm
 
 #End Region
 

@@ -130,6 +130,23 @@ Namespace Controls
             AddHandler Me.ContextMenu.Popup, AddressOf contextmenu_popup
         End Sub
 
+        ''' <summary>
+        ''' Scales the points in cm to the drawing; the bounding rectangle of the scaled points gives
+        ''' location and size.
+        ''' </summary>
+        Public Overrides Sub scaleObject(ByVal factorX As Single, ByVal factorY As Single, ByVal offsetx As Single, ByVal offsetY As Single)
+            If Me.m_PointsInCM Is Nothing Then Return
+            Dim points(Me.m_PointsInCM.Length - 1) As System.Drawing.Point
+            For i As Integer = 0 To Me.m_PointsInCM.Length - 1
+                points(i) = New System.Drawing.Point(CInt(Me.m_PointsInCM(i).X * factorX + offsetx), CInt(Me.m_PointsInCM(i).Y * factorY + offsetY))
+            Next
+            Me.m_Points = points
+            Dim rect As Rectangle = Me.GetRectangle()
+            Me.Location = rect.Location
+            Me.Size_cm = rect.Size
+            Me.ObjectPoints = points
+        End Sub
+
         Public Overrides Sub updateImage()
 
             Dim img As Bitmap

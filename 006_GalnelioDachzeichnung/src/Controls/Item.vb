@@ -452,5 +452,35 @@ Public MustInherit Class Item
 
 #End Region
 
+#Region "Verschattung.IShady Members"
+    ''' <summary>
+    ''' Keeps the first corner and reverses the rest of the clockwise corners.
+    ''' </summary>
+    Public Overridable Function getPoints3DAnticlockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DAnticlockwise_m
+        Dim points_m() As Point3D = Me.getPoints3DClockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass)
+        If points_m Is Nothing Then Return Nothing
+        Dim anticlockwise_m As New List(Of Point3D)
+        For intI As Integer = 0 To points_m.Length - 1
+            anticlockwise_m.Add(points_m(If(intI = 0, 0, points_m.Length - intI)))
+        Next
+        Return anticlockwise_m.ToArray
+    End Function
+
+    ''' <summary>
+    ''' The base item has no 3D shape.
+    ''' </summary>
+    Public Overridable Function getPoints3DClockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DClockwise_m
+        Return Nothing
+    End Function
+
+    Public Overridable Function getShadyID() As String Implements IShady.getShadyID
+        Return Galnelio.Zeichnung.Verschattung.ModVerschattung.getShadyIDDisturbObject(Me.ID)
+    End Function
+
+    Public Overridable Function getFurtherShadyObjects() As IShady() Implements IShady.getFurtherShadyObjects
+        Return Nothing
+    End Function
+#End Region
+
 End Class
 End Namespace

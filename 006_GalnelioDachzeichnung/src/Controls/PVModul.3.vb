@@ -208,7 +208,7 @@ Namespace Controls
         ''' reuses it instead of drawing again. If the caller omits them, the drawn image is dropped
         ''' and every call draws anew.
         ''' </summary>
-        Public Sub updateImage(ByVal p_CheckStatus As Boolean, Optional ByRef p_ImgModulSelectedHochformat As Image = Nothing, Optional ByRef p_ImgModulDeselectedHochformat As Image = Nothing, Optional ByRef p_ImgModulSelectedQuerformat As Image = Nothing, Optional ByRef p_ImgModulDeselectedQuerformat As Image = Nothing, Optional ByRef p_ModulAltHasError As Boolean = False)
+        Public Overloads Sub updateImage(ByVal p_CheckStatus As Boolean, Optional ByRef p_ImgModulSelectedHochformat As Image = Nothing, Optional ByRef p_ImgModulDeselectedHochformat As Image = Nothing, Optional ByRef p_ImgModulSelectedQuerformat As Image = Nothing, Optional ByRef p_ImgModulDeselectedQuerformat As Image = Nothing, Optional ByRef p_ModulAltHasError As Boolean = False)
             If p_CheckStatus Then
                 ' With p_CheckStatus set, all arguments, the cache slots included, go to the other
                 ' overload unchanged.

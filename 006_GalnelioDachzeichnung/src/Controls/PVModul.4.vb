@@ -218,11 +218,11 @@ Partial Public Class PVModul
         End Set
     End Property
 
-    Public Property StrangVerschaltungAuslegungsRichtung() As Typ.Richtung
+    Public Property StrangVerschaltungAuslegungsRichtung() As Galnelio.Typ.Richtung
         Get
             Return m_StrangVerschaltungAuslegungsRichtung
         End Get
-        Set(value As Typ.Richtung)
+        Set(value As Galnelio.Typ.Richtung)
             m_StrangVerschaltungAuslegungsRichtung = value
         End Set
     End Property

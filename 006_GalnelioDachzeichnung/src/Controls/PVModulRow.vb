@@ -5,7 +5,7 @@ Namespace Controls
     ''' One module row as a shading object; its corners come from X_m/Y_m and Width_m/D_m, with C_m
     ''' as the z value of the raised edge.
     ''' </summary>
-    Public Class PVModulRow : Inherits IShady
+    Public Class PVModulRow : Implements IShady
 
 #Region "Properties"
         Public Property ID As Integer
@@ -47,7 +47,7 @@ Namespace Controls
         ''' Returns four corners starting at (X_m, Y_m), then +x, then +x+y, then +y. Which edge is
         ''' raised to z = C_m depends on the two flags.
         ''' </summary>
-        Public Function getPoints3DAnticlockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, _
+        Public Overloads Function getPoints3DAnticlockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, _
                                                    ByVal p_HauptDachBreite_m As Double, _
                                                    ByVal p_HauptDachTiefe_m As Double, _
                                                    ByVal p_Neigung_bogenmass As Double, _
@@ -81,14 +81,14 @@ Namespace Controls
             Return p3ds.ToArray
         End Function
 
-        Public Overrides Function getShadyID() As String
+        Public Function getShadyID() As String Implements IShady.getShadyID
             Return Galnelio.Zeichnung.Verschattung.ModVerschattung.getShadyIDPVModulRow(ID, IndexImFeld)
         End Function
 
-        Public Overloads Overrides Function getPoints3DClockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, _
+        Public Overloads Function getPoints3DClockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, _
                                                                    ByVal p_HauptDachBreite_m As Double, _
                                                                    ByVal p_HauptDachTiefe_m As Double, _
-                                                                   ByVal p_Neigung_bogenmass As Double) As Point3D()
+                                                                   ByVal p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DClockwise_m
 
             ' The base-class entry point always takes the neither-flag case.
             Return getPoints3DClockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass, False, False)
@@ -120,6 +120,17 @@ Namespace Controls
             Next
 
             Return p3d_clockwise.ToArray
+        End Function
+
+        ''' <summary>
+        ''' The interface entry point takes the neither-flag case.
+        ''' </summary>
+        Public Overloads Function getPoints3DAnticlockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DAnticlockwise_m
+            Return getPoints3DAnticlockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass, False, False)
+        End Function
+
+        Public Function getFurtherShadyObjects() As IShady() Implements IShady.getFurtherShadyObjects
+            Return Nothing
         End Function
 #End Region
 

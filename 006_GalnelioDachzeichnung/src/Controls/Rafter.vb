@@ -12,7 +12,7 @@ Namespace Controls
 ''' scaled to the plan.
 ''' </summary>
 Public Class Rafter
-    Inherits Galnelio.Zeichnung.Controls.Item
+    Inherits Item
 
    Private m_idOben As Integer
    Private m_idUnten As Integer
@@ -161,10 +161,10 @@ Public Class Rafter
          If parentRoofElemente.DachModus <> enumDachModus.GestellsystemEbene Then
             GoTo notvisible
          End If
-         If Typ.Dachart.Equals(Me.parentRoofElemente.parentRoof.Dachart, Typ.Dachart.FLACHDACH) Then
+         If Galnelio.Typ.Dachart.Equals(Me.parentRoofElemente.parentRoof.Dachart, Galnelio.Typ.Dachart.FLACHDACH) Then
             GoTo notvisible
          End If
-         If Typ.Dachart.Equals(parentRoofElemente.parentRoof.Dachart, Typ.Dachart.FASSADE) Then
+         If Galnelio.Typ.Dachart.Equals(parentRoofElemente.parentRoof.Dachart, Galnelio.Typ.Dachart.FASSADE) Then
             GoTo notvisible
          End If
 

@@ -23,8 +23,8 @@ Namespace Data
 
 
         '--- Implementierung der Schnittstellen (Interface Implementation)
-        Public MustOverride Function getControl(ByVal pvmodule As IEnumerable(Of Controls.PVModul)) As Controls.IGeneratorEinheit
-        Public MustOverride Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
+        Public MustOverride Function getControl(ByVal pvmodule As IEnumerable(Of Controls.PVModul)) As Controls.IGeneratorEinheit Implements IGeneratoreinheit.getControl
+        Public MustOverride Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul)) Implements IGeneratoreinheit.NachEinlesenAufrufen
 
         ' Interne Identifikation
         Private m_ID As Integer

@@ -3,13 +3,13 @@ Namespace Data
         Inherits Item
 
 #Region "Eigenschaften"
-        Private m_ArtDerDachkonstruktion As Typ.Dachkonstruktion
+        Private m_ArtDerDachkonstruktion As Galnelio.Typ.Dachkonstruktion
 
-        Public Property ArtDerDachkonstruktion As Typ.Dachkonstruktion
+        Public Property ArtDerDachkonstruktion As Galnelio.Typ.Dachkonstruktion
             Get
                 Return m_ArtDerDachkonstruktion
             End Get
-            Set(value As Typ.Dachkonstruktion)
+            Set(value As Galnelio.Typ.Dachkonstruktion)
                 m_ArtDerDachkonstruktion = value
             End Set
         End Property
@@ -60,7 +60,7 @@ Namespace Data
             If nodeName = Get_XMLNode.Dachkonstruktion Then
                 ' A fresh instance is read each time, so a later matching element replaces an
                 ' earlier one.
-                m_ArtDerDachkonstruktion = New Typ.Dachkonstruktion
+                m_ArtDerDachkonstruktion = New Galnelio.Typ.Dachkonstruktion
                 m_ArtDerDachkonstruktion.ReadXml(reader)
                 Return True
             End If
@@ -84,7 +84,7 @@ Namespace Data
 
 
 #Region "Konstruktor"
-        Public Sub New(p_ID As Integer, p_Name As String, p_Eckpunkte As List(Of Drawing.PointF), p_ArtDerDachkonstruktion As Typ.Dachkonstruktion)
+        Public Sub New(p_ID As Integer, p_Name As String, p_Eckpunkte As List(Of Drawing.PointF), p_ArtDerDachkonstruktion As Galnelio.Typ.Dachkonstruktion)
             MyBase.New(p_ID, p_Name, p_Eckpunkte)
 
             ArtDerDachkonstruktion = p_ArtDerDachkonstruktion

@@ -246,7 +246,7 @@ Namespace Data
         ''' <summary>
         ''' Gibt eine Liste aller Punkte absolut im Kartesischen Koordinatensystem zurück
         ''' </summary>
-        Public Overridable Function getPoints3DClockwise_m(ByVal p_ListePunkte3DohneZ_m As List(Of Point3D), ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As List(Of Point3D)
+        Public Overridable Overloads Function getPoints3DClockwise_m(ByVal p_ListePunkte3DohneZ_m As List(Of Point3D), ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As List(Of Point3D)
             ' Returns the same list instance unchanged. Derived classes supply real absolute
             ' positions.
             Return p_ListePunkte3DohneZ_m

@@ -132,7 +132,7 @@ Partial Public Class Dachzeichnung
             Else
                 ' This reads the Dachkonstruktion property, the same member that SparrenDach
                 ' checks, because Visual Basic names are case-insensitive.
-                If Me.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH Then
+                If Me.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return getHorizontaleDK(Me.m_listeDachkonstruktion)
                 Else
                     Return getVertikaleDK(Me.m_listeDachkonstruktion, HochsickenAnzeigen)
@@ -502,7 +502,7 @@ Partial Public Class Dachzeichnung
             ' Flat roofs and facades report a fixed 180 degrees unless the construction is a
             ' SPARRENDACH. Every other roof type, and any SPARRENDACH, reports the stored
             ' m_Ausrichtung_grad.
-            If Me.Dachart = Typ.Dachart.FLACHDACH OrElse Me.Dachart = Typ.Dachart.FASSADE Then
+            If Me.Dachart = Galnelio.Typ.Dachart.FLACHDACH OrElse Me.Dachart = Galnelio.Typ.Dachart.FASSADE Then
                 If Me.SparrenDach Then
                     Return Me.m_Ausrichtung_grad
                 End If

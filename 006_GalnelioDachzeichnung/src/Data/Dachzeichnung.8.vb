@@ -4,7 +4,7 @@ Namespace Data
 Partial Public Class Dachzeichnung
     Implements System.Xml.Serialization.IXmlSerializable
 
-    Public Sub erzeugeDachEckpunkte(ByVal p_Dachart As Typ.Dachart, ByVal p_EckPunkteImUhrzeigerSinnSortieren As Boolean, ByVal p_DachAbmessungen_a_mm As Decimal, ByVal p_DachAbmessungen_b_mm As Decimal, Optional ByVal p_DachAbmessungen_c_mm As Decimal = 0, Optional ByVal p_DachAbmessungen_d_mm As Decimal = 0, Optional ByVal p_DachAbmessungen_e_mm As Decimal = 0)
+    Public Sub erzeugeDachEckpunkte(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_EckPunkteImUhrzeigerSinnSortieren As Boolean, ByVal p_DachAbmessungen_a_mm As Decimal, ByVal p_DachAbmessungen_b_mm As Decimal, Optional ByVal p_DachAbmessungen_c_mm As Decimal = 0, Optional ByVal p_DachAbmessungen_d_mm As Decimal = 0, Optional ByVal p_DachAbmessungen_e_mm As Decimal = 0)
 
         Dim ListeDachEckpunkteReferenz As List(Of System.Drawing.PointF)
         Dim ListeDachEckpunkteOhneAusrichtung As List(Of System.Drawing.PointF)
@@ -13,9 +13,9 @@ Partial Public Class Dachzeichnung
         ListeDachEckpunkteReferenz = New List(Of System.Drawing.PointF)
         ListeDachEckpunkteOhneAusrichtung = New List(Of System.Drawing.PointF)
 
-        If p_Dachart = Typ.Dachart.SATTELDACH OrElse p_Dachart = Typ.Dachart.PULTDACH OrElse p_Dachart = Typ.Dachart.FASSADE OrElse p_Dachart = Typ.Dachart.FLACHDACH Then
+        If p_Dachart = Galnelio.Typ.Dachart.SATTELDACH OrElse p_Dachart = Galnelio.Typ.Dachart.PULTDACH OrElse p_Dachart = Galnelio.Typ.Dachart.FASSADE OrElse p_Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
 
-            If p_Dachart = Typ.Dachart.FLACHDACH AndAlso Not AusrichtungIgnorieren Then
+            If p_Dachart = Galnelio.Typ.Dachart.FLACHDACH AndAlso Not AusrichtungIgnorieren Then
 
                 If m_Dachparallel Then
                     Ausrichtungsfaktor = 1
@@ -78,7 +78,7 @@ Partial Public Class Dachzeichnung
                 ListeDachEckpunkteReferenz.Add(New PointF(0, p_DachAbmessungen_b_mm))
             End If
 
-        ElseIf p_Dachart = Typ.Dachart.WALMDACH Then
+        ElseIf p_Dachart = Galnelio.Typ.Dachart.WALMDACH Then
 
             Dim h_mm As Decimal = 0
             Try
@@ -112,7 +112,7 @@ Partial Public Class Dachzeichnung
                 ListeDachEckpunkteReferenz.Add(New PointF(0 + versatz_mm, 0))
             End If
 
-        ElseIf p_Dachart = Typ.Dachart.SCHLEPPDACH Then
+        ElseIf p_Dachart = Galnelio.Typ.Dachart.SCHLEPPDACH Then
 
             ' The a × b rectangle sits above y = c, and a part of depth c hangs below it between x
             ' = e and x = a − d. If c, d and e stay 0, several points coincide and only the
@@ -126,7 +126,7 @@ Partial Public Class Dachzeichnung
             ListeDachEckpunkteReferenz.Add(New PointF(p_DachAbmessungen_a_mm, p_DachAbmessungen_c_mm + p_DachAbmessungen_b_mm))
             ListeDachEckpunkteReferenz.Add(New PointF(0, p_DachAbmessungen_c_mm + p_DachAbmessungen_b_mm))
 
-        ElseIf p_Dachart = Typ.Dachart.KRUEPPELWALMDACH Then
+        ElseIf p_Dachart = Galnelio.Typ.Dachart.KRUEPPELWALMDACH Then
 
             Dim walmHoehe_mm As Decimal = 0
             Try
@@ -146,7 +146,7 @@ Partial Public Class Dachzeichnung
             ListeDachEckpunkteReferenz.Add(New PointF((p_DachAbmessungen_c_mm - p_DachAbmessungen_a_mm) / 2, p_DachAbmessungen_b_mm + walmHoehe_mm))
             ListeDachEckpunkteReferenz.Add(New PointF(0, p_DachAbmessungen_b_mm))
 
-        ElseIf p_Dachart = Typ.Dachart.DREIECKDACH Then
+        ElseIf p_Dachart = Galnelio.Typ.Dachart.DREIECKDACH Then
 
             Dim halbeBreite_mm As Decimal = p_DachAbmessungen_b_mm / 2
             Dim dreieckHoehe_mm As Decimal = 0
@@ -167,7 +167,7 @@ Partial Public Class Dachzeichnung
         ' The unrotated points are replaced only for a flat roof that is not parallel; otherwise
         ' the field keeps its previous value. With AusrichtungIgnorieren set, no unrotated points
         ' were collected, so an empty list is stored.
-        If p_Dachart = Typ.Dachart.FLACHDACH AndAlso m_Dachparallel = False Then
+        If p_Dachart = Galnelio.Typ.Dachart.FLACHDACH AndAlso m_Dachparallel = False Then
             ListeDachEckpunkteOhneAusrichtungFuerFlachdach = New List(Of Data.RoofPoint)
             For iPunkt As Integer = 0 To ListeDachEckpunkteOhneAusrichtung.Count - 1
                 Dim Punkt As PointF = ListeDachEckpunkteOhneAusrichtung(iPunkt)

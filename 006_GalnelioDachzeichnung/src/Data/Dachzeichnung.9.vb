@@ -23,7 +23,7 @@ Namespace Data
       Dim Punkte As New List(Of PointF)
       ' A flat roof uses the corner points without the alignment points only when that list has
       ' entries. Otherwise it falls back to the normal corner list.
-      If Dachart = Typ.Dachart.FLACHDACH AndAlso _
+      If Dachart = Galnelio.Typ.Dachart.FLACHDACH AndAlso _
         Not (ListeDachEckpunkteOhneAusrichtungFuerFlachdach Is Nothing) AndAlso _
         ListeDachEckpunkteOhneAusrichtungFuerFlachdach.Count > 0 Then
         'Flachdach
@@ -61,13 +61,13 @@ Namespace Data
         If p_HochsickenAnzeigen Then
           'Hochsicken werden angezeigt
 
-          If dk.ArtDerDachkonstruktion Is Typ.Dachkonstruktion.BLECHDACH Then
+          If dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.BLECHDACH Then
             getVertikaleDK.Add(dk)
           End If
 
         Else
           'Hochsicken werden nicht angezeigt
-          If dk.ArtDerDachkonstruktion Is Typ.Dachkonstruktion.SPARRENDACH Then
+          If dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
             getVertikaleDK.Add(dk)
           End If
 
@@ -83,7 +83,7 @@ Namespace Data
       getHorizontaleDK = New List(Of Dachkonstruktion)
       For Each dk As Dachkonstruktion In p_DKs
         ' Only PFETTENDACH entries count as horizontal construction.
-        If dk.ArtDerDachkonstruktion Is Typ.Dachkonstruktion.PFETTENDACH Then
+        If dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
           getHorizontaleDK.Add(dk)
         End If
       Next

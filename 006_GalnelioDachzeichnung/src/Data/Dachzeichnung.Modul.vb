@@ -9,8 +9,6 @@ Namespace Data
 Partial Public Class Dachzeichnung
     Implements System.Xml.Serialization.IXmlSerializable
 
-    Public Overridable Property PVModul() As IPVModul
-
     ''' <summary>
     ''' Value type: a new instance has wechselRichter Nothing and zero counts, and list elements
     ''' must be replaced to change them.

@@ -329,7 +329,7 @@ Public Partial Class Item
                                                            ByVal p_Neigung_bogenmass As Double, _
                                                            ByVal p_DachEckpunkte As List(Of RoofPoint), _
                                             ByVal p_HauptDachNeigung_bogenmass As Double, _
-                                            ByVal p_AusrichtungHauptdach_Grad As Integer) As Verschattung.Point3D() Implements Verschattung.IShady.getPoints3DAnticlockwise_m
+                                            ByVal p_AusrichtungHauptdach_Grad As Integer) As Verschattung.Point3D()
         Dim points_m() As Verschattung.Point3D = Nothing
 
         points_m = Me.getPoints3DClockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass, p_DachEckpunkte, p_HauptDachNeigung_bogenmass, p_AusrichtungHauptdach_Grad)
@@ -361,8 +361,27 @@ Public Partial Class Item
                                                        ByVal p_Neigung_bogenmass As Double, _
                                                        ByVal p_DachEckpunkte As List(Of RoofPoint), _
                                             ByVal p_HauptDachNeigung_bogenmass As Double, _
-                                            ByVal p_AusrichtungHauptdach_Grad As Integer) As Verschattung.Point3D() Implements Verschattung.IShady.getPoints3DClockwise_m
+                                            ByVal p_AusrichtungHauptdach_Grad As Integer) As Verschattung.Point3D()
 
+    End Function
+
+    ''' <summary>
+    ''' Without the roof corner points.
+    ''' </summary>
+    Public Overridable Function getPoints3DAnticlockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As Verschattung.Point3D() Implements Verschattung.IShady.getPoints3DAnticlockwise_m
+        Return Me.getPoints3DAnticlockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass, Nothing)
+    End Function
+
+    Public Overridable Function getPoints3DClockwise_m(ByVal p_HauptDachFirstHoehe_m As Double, ByVal p_HauptDachBreite_m As Double, ByVal p_HauptDachTiefe_m As Double, ByVal p_Neigung_bogenmass As Double) As Verschattung.Point3D() Implements Verschattung.IShady.getPoints3DClockwise_m
+        Return Me.getPoints3DClockwise_m(p_HauptDachFirstHoehe_m, p_HauptDachBreite_m, p_HauptDachTiefe_m, p_Neigung_bogenmass, Nothing)
+    End Function
+
+    Public Overridable Function getShadyID() As String Implements Verschattung.IShady.getShadyID
+        Return Galnelio.Zeichnung.Verschattung.ModVerschattung.getShadyIDDisturbObject(Me.ID)
+    End Function
+
+    Public Overridable Function getFurtherShadyObjects() As Verschattung.IShady() Implements Verschattung.IShady.getFurtherShadyObjects
+        Return Nothing
     End Function
 
 #End Region

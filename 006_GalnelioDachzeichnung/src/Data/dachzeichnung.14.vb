@@ -116,13 +116,13 @@ Partial Public Class Dachzeichnung
             ' module not yet written.
             For zaehlend As Integer = 1 To verschaltungsdetail.anzahlModule
                 Select Case p_Richtung
-                    Case Typ.Richtung.UNTEN
+                    Case Galnelio.Typ.Richtung.UNTEN
                         aktuellesModul = getNextModulFuerStrangVonLinksUntenNachOben(aktuellesModul, erstes, p_PVModulLaenge_mm, p_PVModulBreite_mm, p_ModuleGleicherAusrichtung)
-                    Case Typ.Richtung.OBEN
+                    Case Galnelio.Typ.Richtung.OBEN
                         aktuellesModul = getNextModulFuerStrangVonLinksObenNachUnten(aktuellesModul, erstes, p_PVModulLaenge_mm, p_PVModulBreite_mm, p_ModuleGleicherAusrichtung)
-                    Case Typ.Richtung.RECHTS
+                    Case Galnelio.Typ.Richtung.RECHTS
                         aktuellesModul = getNextModulFuerStrangVonRechtsUntenNachLinks(aktuellesModul, erstes, p_PVModulLaenge_mm, p_PVModulBreite_mm, p_ModuleGleicherAusrichtung)
-                    Case Typ.Richtung.LINKS
+                    Case Galnelio.Typ.Richtung.LINKS
                         aktuellesModul = getNextModulFuerStrangVonLinksUntenNachRechts(aktuellesModul, erstes, p_PVModulLaenge_mm, p_PVModulBreite_mm, p_ModuleGleicherAusrichtung)
                 End Select
                 erstes = False

@@ -120,5 +120,17 @@ Public Class ZoneEinteilung
     Public Sub New()
         MyBase.new()
     End Sub
+
+    ''' <summary>
+    ''' Takes the roof's width and height (along the slope), its height above ground and its
+    ''' pitch, and works out the zones from them.
+    ''' </summary>
+    Public Sub New(ByVal p_Dachbreite_mm As Double, ByVal p_Dachhoehe_mm As Double, ByVal p_DachhoeheUeberGOK As Double, ByVal p_Dachneigung_Grad As Double)
+        m_Dachbreite_mm = p_Dachbreite_mm
+        m_Dachhoehe_mm = p_Dachhoehe_mm
+        m_DachhoeheUeberGOK = p_DachhoeheUeberGOK
+        m_Dachneigung_Grad = p_Dachneigung_Grad
+        UpdateEinteilungen()
+    End Sub
 End Class
 End Namespace

@@ -26,6 +26,12 @@ Public Class ZoneEinteilungFlachdach
     End Property
     '----------------------------------------------------------------------------'
 
+    Public Sub New(ByVal p_Dachbreite_mm As Double, ByVal p_Dachhoehe_mm As Double, ByVal p_DachhoeheUeberGOK As Double, ByVal p_Dachneigung_Grad As Double)
+        MyBase.New(p_Dachbreite_mm, p_Dachhoehe_mm, p_DachhoeheUeberGOK, p_Dachneigung_Grad)
+        UpdateEinteilungen()
+    End Sub
+    '----------------------------------------------------------------------------'
+
     '============================================================================'
     ' Methods
     '============================================================================'

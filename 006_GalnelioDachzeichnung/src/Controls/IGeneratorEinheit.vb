@@ -1,0 +1,15 @@
+Namespace Controls
+
+    ''' <summary>
+    ''' Eine gezeichnete Einheit zusammengehöriger PV-Module (Reihe, Spalte ...).
+    ''' </summary>
+    Public Interface IGeneratorEinheit
+        ReadOnly Property PV_Module As IList(Of PVModul)
+        ReadOnly Property ZusammengehoerigeElemente As IList(Of IList(Of PVModul))
+        ReadOnly Property Height_cm As Single
+        ReadOnly Property Width_cm As Single
+        ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()
+        Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
+    End Interface
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace Data
+
+    ''' <summary>
+    ''' Die Daten einer Einheit zusammengehöriger PV-Module, wie sie mit der Dachzeichnung gespeichert werden.
+    ''' </summary>
+    Public Interface IGeneratoreinheit
+        Inherits System.Xml.Serialization.IXmlSerializable
+        Function getControl(ByVal pvmodule As IEnumerable(Of Controls.PVModul)) As Controls.IGeneratorEinheit
+        Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
+    End Interface
+
+End Namespace

@@ -1,0 +1,7 @@
+''' <summary>
+''' Reihenabstand eines Modulfelds.
+''' </summary>
+Public Enum AbstandStatus
+    einreihig
+    mehrreihig
+End Enum

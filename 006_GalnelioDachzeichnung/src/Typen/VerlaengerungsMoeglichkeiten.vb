@@ -1,0 +1,7 @@
+''' <summary>
+''' In welche Richtungen Schienen verlängert werden können.
+''' </summary>
+Public Enum VerlaengerungsMoeglichkeiten
+    KEINE
+    Beide
+End Enum

@@ -1,0 +1,25 @@
+''' <summary>
+''' Art einer Schiene des Gestellsystems.
+''' </summary>
+Public Enum enumArtDerSchiene
+    Standard
+    Grundschiene
+    Tragschiene
+    Querschiene
+    Mittelquerschiene
+    Bodenschiene
+    Dachschiene
+    EINLEGESCHIENE
+    GrundSchiene_Drittel
+    MODULRAHMENTEILER
+    Modultraeger
+    Modultragprofil
+    Montageschiene
+    OBERSCHIENE
+    Parallelschiene
+    Riegel
+    RiegelQuer
+    SchieneOberSolarmodul
+    Unterschiene
+    VertikaleSchiene
+End Enum

@@ -1,0 +1,10 @@
+''' <summary>
+''' Ebene, in der die Dachzeichnung bearbeitet wird.
+''' </summary>
+Public Enum enumDachModus
+    ModulEbene
+    GestellsystemEbene
+    SeitenAnsicht
+    Strangverschaltung
+    StrangverschaltungVekabelungsEbene
+End Enum

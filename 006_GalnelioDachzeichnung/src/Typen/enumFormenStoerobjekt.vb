@@ -1,0 +1,12 @@
+''' <summary>
+''' Grundform eines Störobjekts.
+''' </summary>
+Public Enum enumFormenStoerobjekt
+    Unbekannt
+    Viereck
+    DreieckGleichschenkling
+    DreieckRechterWinkelLinksOben
+    DreieckRechterWinkelLinksUnten
+    DreieckRechterWinkelRechtsOben
+    DreieckRechterWinkelRechtsUnten
+End Enum

@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Gestellsystem
+
+    Public Interface IGestellsystem
+    End Interface
+
+End Namespace

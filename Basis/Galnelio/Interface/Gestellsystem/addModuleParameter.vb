@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Gestellsystem
+
+    Public Class addModuleParameter
+    End Class
+
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Object
+
+    Public Interface IObject
+    End Interface
+
+End Namespace

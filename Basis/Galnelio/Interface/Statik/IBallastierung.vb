@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Statik
+
+    Public Interface IBallastierung
+    End Interface
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace Galnelio.Interface.Strangverschaltung.Anschlussklemme
+
+    ''' <summary>
+    ''' Eine Anschlussklemme: wie viele Stränge mit wie vielen Modulen an ihr hängen.
+    ''' </summary>
+    Public Interface IData
+        ReadOnly Property AnzahlStrings As Integer
+        ReadOnly Property AnzahlModuleProString As Integer
+        Property InterneVerschaltungsIndex As Integer
+    End Interface
+
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Strangverschaltung
+
+    Public Interface IWechselrichter
+    End Interface
+
+End Namespace

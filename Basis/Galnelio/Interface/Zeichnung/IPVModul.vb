@@ -1,0 +1,6 @@
+Namespace Galnelio.Interface.Zeichnung
+
+    Public Interface IPVModul
+    End Interface
+
+End Namespace

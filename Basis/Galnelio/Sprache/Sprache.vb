@@ -1,0 +1,36 @@
+Namespace Galnelio.Sprache
+
+    ''' <summary>
+    ''' Liefert zu einem Textschlüssel den Text der eingestellten Sprache. Die Texte werden mit
+    ''' setText eingetragen; ein Schlüssel ohne Text liefert sich selbst.
+    ''' </summary>
+    Public Class Sprache
+
+        Private Shared ReadOnly m_Texte As New Dictionary(Of String, String)
+
+        Private Shared m_Instance As Sprache
+
+        Public Shared Function GetInstance() As Sprache
+            If m_Instance Is Nothing Then m_Instance = New Sprache()
+            Return m_Instance
+        End Function
+
+        ''' <summary>Trägt den Text zu einem Schlüssel ein.</summary>
+        Public Shared Sub setText(ByVal p_TextKey As String, ByVal p_Text As String)
+            m_Texte(p_TextKey) = p_Text
+        End Sub
+
+        Public Shared Function getText(ByVal p_TextKey As String) As String
+            If p_TextKey Is Nothing Then Return String.Empty
+            Dim text As String = Nothing
+            If m_Texte.TryGetValue(p_TextKey, text) Then Return text
+            Return p_TextKey
+        End Function
+
+        Public Shared Function getText(ByVal p_TextNr As Integer) As String
+            Return getText(p_TextNr.ToString())
+        End Function
+
+    End Class
+
+End Namespace
