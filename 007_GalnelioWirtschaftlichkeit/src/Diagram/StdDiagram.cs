@@ -77,9 +77,9 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
         /// Stifte für die Kurvendarstellung.
         /// </summary>
         internal Pen[] pensLine = new Pen[]{ 
-Helper.NewPen(Color.FromArgb(0, 155, 20)),
-Helper.NewPen(Color.FromArgb(155, 20, 0)),
-Helper.NewPen(Color.FromArgb(20, 0, 155))
+Helper.Helper.NewPen(Color.FromArgb(0, 155, 20)),
+Helper.Helper.NewPen(Color.FromArgb(155, 20, 0)),
+Helper.Helper.NewPen(Color.FromArgb(20, 0, 155))
         };
 
         /// <summary>

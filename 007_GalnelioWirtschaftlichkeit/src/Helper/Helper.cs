@@ -13,5 +13,13 @@ namespace Galnelio.Wirtschaftlichkeit.Helper
             // culture.
             return val.ToString("N", nummerFormat);
         }
+
+        /// <summary>
+        /// Ein Stift in der Farbe
+        /// </summary>
+        public static System.Drawing.Pen NewPen(System.Drawing.Color p_Farbe)
+        {
+            return new System.Drawing.Pen(p_Farbe);
+        }
     }
 }
