@@ -277,7 +277,7 @@ Public Module ModMelvaToLizenz
                 Return False
 
             InstallDate = Now
-            If InstallDate.ToString("yyyy-MM-dd").CompareTo(keyValue) < 0 Then _
+            If InstallDate.ToString("yyyy-MM-dd").CompareTo(Left(keyValue, 10)) < 0 Then _
                 Return False
 
             HashCode = ""
@@ -358,7 +358,7 @@ Public Module ModMelvaToLizenz
             Directory.CreateDirectory(strDir)
 
 
-        Return strDir & "license.lic"
+        Return Path.Combine(strDir, "license.lic")
     End Function
 
     Friend Function getLicense() As Lizenz

@@ -51,6 +51,7 @@ Partial Public Module ModPVscout
                                               AddressOf HauptfensterAnzeigen)
 
         AddHandler g_dlgSplash.LicenseNotValid, AddressOf dlgSplash_LicenseNotValid
+        AddHandler g_dlgSplash.NetworkdrivesNotFound, AddressOf dlgSplash_NetworkdrivesNotFound
 
         g_dlgSplash.Show()
         g_dlgSplash.BringToFront()
@@ -106,6 +107,7 @@ Partial Public Module ModPVscout
     Private Sub dlgSplash_LicenseNotValid(p_sender As Object, p_e As Object, p_exLizenz As Object)
 
         ' An invalid license ends the application from the splash event.
+        g_SplashScreenLicenseNotValid = True
         Application.Exit()
 
     End Sub

@@ -104,7 +104,7 @@ Namespace Galnelio.Typ
         End Function
 
         Public Overloads Shared Function Equals(ByVal objA As Entscheidung, ByVal objB As Entscheidung) As Boolean
-            Return Base.Equals(objA, objB)
+            Return Entscheidung.Equals(objA, objB)
         End Function
 
         Public Overloads Shared Operator =(ByVal p_objA As EntscheidungErweitert, ByVal p_objB As EntscheidungErweitert) As Boolean
