@@ -15,7 +15,7 @@ Public Class Lizenz
     Public Property SoftwareVersion As String
     Public Property MaxSoftwareName As String
     Public Property MaxSoftwareVersion As String
-    Public Property Level As Integer
+    Public Property SoftwareLevel As Integer
     Public Property UpdateBerechtigt As Boolean
     Public Property LizenzArt As enumlizenzArt
     Public Property dateOfActivation As Date
@@ -45,7 +45,7 @@ Public Class Lizenz
                    ByVal p_Datum As Date, ByVal p_ServerAntwort As String, ByVal p_Seriennummer As String,
                    ByVal p_CPU As String, ByVal p_Motherboard As String, ByVal p_HDD1 As String)
         Me.New(p_SoftwareName, enumlizenzArt.lizenzArt_Online_Aktivierung, p_UpdateBerechtigt, p_Datum, p_ServerAntwort, p_Seriennummer, p_CPU, p_Motherboard, p_HDD1)
-        Me.Level = p_Level
+        Me.SoftwareLevel = p_Level
     End Sub
 
     Public Sub New(ByVal p_SoftwareName As String, ByVal p_LizenzArt As enumlizenzArt, ByVal p_UpdateBerechtigt As Boolean,
@@ -115,6 +115,22 @@ Public Class Lizenz
     End Function
 #End Region
 
+#Region "Verborgene Texte"
+    ''' <summary>
+    ''' Entschlüsselt nichts: gibt die Nummer des Textes als Text zurück.
+    ''' </summary>
+    Public Shared Function getLokalisierteText(ByVal p_Nummer As Integer) As String
+        Return CStr(p_Nummer)
+    End Function
+
+    ''' <summary>
+    ''' Entschlüsselt nichts: gibt die Nummer der Id als Text zurück.
+    ''' </summary>
+    Public Shared Function getLokalisierteLizenzId(ByVal p_Nummer As Integer) As String
+        Return CStr(p_Nummer)
+    End Function
+#End Region
+
 #Region "Setzen"
     Public Sub setSoftware(ByVal p_SoftwareName As String, ByVal p_SoftwareVersion As String)
         Me.SoftwareName = p_SoftwareName
@@ -127,7 +143,7 @@ Public Class Lizenz
     End Sub
 
     Public Sub setLevel(ByVal p_Level As Integer)
-        Me.Level = p_Level
+        Me.SoftwareLevel = p_Level
     End Sub
 
     Public Sub setUpdateBerechtigt(ByVal p_UpdateBerechtigt As Boolean)

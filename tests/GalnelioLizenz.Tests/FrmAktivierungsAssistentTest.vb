@@ -34,11 +34,30 @@ Public Class FrmAktivierungsAssistentTest
     End Sub
 
     Private Shared Function NeuerAssistent() As FrmAktivierungsAssistent
+        ' The online pages finish through a BackgroundWorker, whose completion is posted to the
+        ' message loop of this thread (pumped by Application.DoEvents).
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim l_Form As New FrmAktivierungsAssistent("Aktivierung", Nothing, "GalnelioTest", "Galnelio", "1.0", Now, 20, False, Function(p_Text) p_Text)
         l_Form.Show()
         Application.DoEvents()
         Return l_Form
     End Function
+
+    <Fact>
+    Public Sub ShowFrmAktivierungsAssistent_oeffnetDenAssistenten()
+        ModMsgBox.initMsgBox(Function(p_Form, p_Text, p_Stil, p_Titel) MsgBoxResult.Yes, Nothing)
+        Try
+            ' Twice: the second call reads the encrypted error counter the first one wrote.
+            For i As Integer = 1 To 2
+                Dim l_Fenster As List(Of String) = MitFensterSchliessen(
+                    Sub() ModFrmAktivierungsAssistent.showFrmAktivierungsAssistent("Aktivierung", Nothing, Nothing, "", "", "", "", "GalnelioTest", "Galnelio", "1.0",
+                                                                                   Now, 20, "", "", False, Function(p_Text) p_Text))
+                Assert.Equal({"Aktivierung"}, l_Fenster)
+            Next
+        Finally
+            ModMsgBox.initMsgBox(Nothing, Nothing)
+        End Try
+    End Sub
 
     <Fact>
     Public Sub OnlineAktivierung_vomLizenzserverAbgelehnt()

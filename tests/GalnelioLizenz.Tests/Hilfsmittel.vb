@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -22,36 +21,22 @@ Friend Module Hilfsmittel
     End Function
 
     ''' <summary>
-    ''' Führt p_Aktion in einem eigenen STA-Thread aus und schließt jedes Fenster, das sie dabei
-    ''' modal öffnet (z. B. ein MsgBox); gibt die Titel und Texte der geschlossenen Fenster zurück.
+    ''' Führt p_Aktion aus und schließt jedes Fenster, das sie dabei modal öffnet (z. B. ein MsgBox),
+    ''' über einen Timer, den die modale Nachrichtenschleife bedient; gibt die Titel der geschlossenen
+    ''' Fenster zurück.
     ''' </summary>
     Friend Function MitFensterSchliessen(ByVal p_Aktion As Action) As List(Of String)
         Dim l_Geschlossen As New List(Of String)
-        Dim l_Fehler As System.Exception = Nothing
-        Dim l_Thread As New Thread(Sub()
-                                       Try
-                                           p_Aktion()
-                                       Catch ex As System.Exception
-                                           l_Fehler = ex
-                                       End Try
-                                   End Sub)
-        l_Thread.SetApartmentState(ApartmentState.STA)
-        l_Thread.Start()
-        Dim l_Ende As Date = Now.AddSeconds(60)
-        Do While l_Thread.IsAlive AndAlso Now < l_Ende
-            Thread.Sleep(200)
-            For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
-                Try
-                    l_Form.Invoke(Sub()
-                                      l_Geschlossen.Add(l_Form.Text)
-                                      l_Form.Close()
-                                  End Sub)
-                Catch ex As System.Exception
-                End Try
-            Next
-        Loop
-        Assert.False(l_Thread.IsAlive, "Die Aktion ist nicht fertig geworden.")
-        If l_Fehler IsNot Nothing Then Throw New Reflection.TargetInvocationException(l_Fehler)
+        Using l_Timer As New Timer() With {.Interval = 200}
+            AddHandler l_Timer.Tick, Sub()
+                                         For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                             l_Geschlossen.Add(l_Form.Text)
+                                             l_Form.Close()
+                                         Next
+                                     End Sub
+            l_Timer.Start()
+            p_Aktion()
+        End Using
         Return l_Geschlossen
     End Function
 
