@@ -70,6 +70,19 @@ Public Partial Class Item
 
 #Region "Constructor"
 
+    Public Sub New()
+        Me.New(0, String.Empty, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Copy of p_Item: ID, name, a copy of its corner points, selection and orientation.
+    ''' </summary>
+    Public Sub New(ByVal p_Item As Item)
+        Me.New(p_Item.m_ID, p_Item.m_Name, p_Item.m_listeEckpunkteVonLinksUnten_m)
+        m_Selected = p_Item.m_Selected
+        m_Ausrichtung_Grad = p_Item.m_Ausrichtung_Grad
+    End Sub
+
     ''' <summary>
     ''' Each point goes into a new list, so later edits to the caller's list do not reach this item.
     ''' Passing Nothing gives an empty list, not Nothing.

@@ -11,6 +11,18 @@ Namespace Data
         Inherits Item
 
         Private m_DirektePosition_mm As PointF
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' A roof corner at p_DirektePosition_mm.
+        ''' </summary>
+        Public Sub New(ByVal p_ID As Integer, ByVal p_Name As String, ByVal p_DirektePosition_mm As PointF)
+            MyBase.New(p_ID, p_Name, Nothing)
+            m_DirektePosition_mm = p_DirektePosition_mm
+        End Sub
 #Region "Properties"
         Public Property DirektePosition_mm() As PointF
             Get
@@ -95,9 +107,18 @@ Namespace Data
 
         Public Overrides Sub WriteXml(ByVal writer As XmlWriter)
             MyBase.WriteXml(writer)
-            writer.WriteElementString(S.ID, XmlConvert.ToString(m_DirektePosition_mm.X))
-            writer.WriteElementString(S.ID, XmlConvert.ToString(m_DirektePosition_mm.Y))
+            writer.WriteElementString(NameOf(DirektePosition_mm) & "_X", XmlConvert.ToString(m_DirektePosition_mm.X))
+            writer.WriteElementString(NameOf(DirektePosition_mm) & "_Y", XmlConvert.ToString(m_DirektePosition_mm.Y))
         End Sub
+
+        Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
+            Select Case p_reader.LocalName
+                Case NameOf(DirektePosition_mm) & "_X" : m_DirektePosition_mm.X = XmlConvert.ToSingle(p_reader.ReadElementString())
+                Case NameOf(DirektePosition_mm) & "_Y" : m_DirektePosition_mm.Y = XmlConvert.ToSingle(p_reader.ReadElementString())
+                Case Else : Return MyBase.ReadXmlSelect(p_reader)
+            End Select
+            Return True
+        End Function
 #End Region
 
         Public Overrides Function Equals(ByVal p_Obj As Object) As Boolean
