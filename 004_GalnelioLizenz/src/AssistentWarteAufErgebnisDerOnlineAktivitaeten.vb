@@ -210,7 +210,7 @@ Public Class AssistentWarteAufErgebnisDerOnlineAktivitaeten
                         ' File.Delete does not throw for a missing file. Other failures are only
                         ' written to the console; the file stays and the wizard continues.
                         System.IO.File.Delete(.getLicenseFileName)
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                         Console.WriteLine(String.Concat("Lizenzdatei ", .getLicenseFileName, " konnte nicht gelöscht werden."))
                     End Try
                 ' These two answers, and any state not listed, leave the licence file as it is.
@@ -267,7 +267,7 @@ Public Class AssistentWarteAufErgebnisDerOnlineAktivitaeten
                     'Lizenz-Datei löschen
                     Try
                         System.IO.File.Delete(.getLicenseFileName)
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                         ' A failed delete turns the headline back to negative, although the server
                         ' has already taken the licence back.
                         If m_funcGetText IsNot Nothing Then

@@ -551,7 +551,7 @@ Public Module ModFrmAktivierungsAssistent
             Try
                 System.Diagnostics.Process.Start(p_filenameAktivierungsFax)
 
-            Catch ex As Exception
+            Catch ex As System.Exception
                 'Datei konnte nicht geöffnet werden
                 showMsgBox(p_sender, getText("msgfaxpathmissing"), MsgBoxStyle.Critical, "")
             End Try
@@ -590,7 +590,7 @@ Public Module ModFrmAktivierungsAssistent
             ' Any failure to start the mail program, for example when no handler is registered for
             ' mailto, shows msgemailerror.
             Process.Start(String.Format(strTo, strEmpfaenger, strBetreff, strBody))
-        Catch ex As Exception
+        Catch ex As System.Exception
             showMsgBox(p_sender, getText("msgemailerror"), MsgBoxStyle.Critical, "")
         End Try
     End Sub

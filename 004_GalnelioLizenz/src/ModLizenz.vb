@@ -846,7 +846,7 @@ Public Module ModLizenz
         End If
         Try
             Dim versionInfo As Version = New Version(ret)
-        Catch ex As Exception
+        Catch ex As System.Exception
             Return String.Empty
         End Try
         Return ret

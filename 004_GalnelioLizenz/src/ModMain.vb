@@ -13,7 +13,7 @@ Public Module ModMain
                             Console.Out.WriteLine(sSeriennummer)
                             MsgBox(sSeriennummer, MsgBoxStyle.OkOnly)
                             Console.WriteLine(sSeriennummer)
-                        Catch ex As Exception
+                        Catch ex As System.Exception
                             Dim sMessage As String = My.Resources.lblExcepSerial & p_Args(1) & ": " & ex.Message
                             Console.WriteLine(sMessage)
                         End Try
@@ -56,7 +56,7 @@ Public Module ModMain
                         Dim bLic As Boolean = ModLizenz.aquireLicense(sArgument1, sArgument2, sArgument3, sArgument4, oProxy)
                         Dim sMessage As String = TryCast(IIf(bLic, My.Resources.lblConsoleSuccess, My.Resources.lblConsoleFailure), String)
                         Console.WriteLine(sMessage)
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                         Dim sMessage As String = My.Resources.lblExcepGeneric & ex.Message
                         Console.WriteLine(sMessage)
                     End Try

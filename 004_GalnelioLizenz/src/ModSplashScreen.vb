@@ -104,7 +104,7 @@ Public Module ModSplashScreen
             If l_StateLockedLicense = ModLizenz.stateLockedLicense.SeriennummerGesperrt Then
                 Try
                     IO.File.Delete(p_funcGetLicenseFileName())
-                Catch ex As Exception
+                Catch ex As System.Exception
                     Console.WriteLine("")
                 End Try
                 Throw New LicenseNotValid
@@ -148,7 +148,7 @@ Public Module ModSplashScreen
                         If ModMsgBox.showMsgBoxTimer(p_ParentForm, p_strLizenzMussAktualisiertWerden, l_Delay, MsgBoxStyle.Information, p_strLizenzverwaltung) = MsgBoxResult.Ok Then
                             p_subShowFrmAktivierungsAssistent()
                         End If
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                     End Try
                 End If
             End If
@@ -236,7 +236,7 @@ Public Module ModSplashScreen
                     ' file could be removed.
                     Try
                         IO.File.Delete(p_funcGetLicenseFileName())
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                         Console.WriteLine("")
                     End Try
                     Throw New LicenseNotValid
@@ -335,7 +335,7 @@ Public Module ModSplashScreen
                         If ModMsgBox.showMsgBoxTimer(p_ParentForm, p_strLizenzMussAktualisiertWerden, l_Delay, MsgBoxStyle.Information, p_strLizenzverwaltung) = MsgBoxResult.Ok Then
                             p_subShowFrmAktivierungsAssistent()
                         End If
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                     End Try
                 End If
             End If

@@ -47,6 +47,15 @@ Public Class ModMainTest
     End Sub
 
     ''' <summary>
+    ''' A proxy port that is not a whole number is reported with the generic message, before any request.
+    ''' </summary>
+    <Fact>
+    Public Sub ProxyPortKeineZahl_meldetFehler()
+        Dim l_Ausgabe As String = Konsole(Sub() ModMain.Main("--Seriennummer", "Galnelio", "1.0", "SN-4711-0815", NeueDatei(".lic"), "proxy", "acht"))
+        Assert.StartsWith("Fehler: ", l_Ausgabe)
+    End Sub
+
+    ''' <summary>
     ''' The activation takes 4 to 8 arguments after the option (5 to 9 in all); the serial-number form
     ''' takes exactly one. Any other count, and an unknown option, throws with the help as message.
     ''' </summary>
