@@ -38,6 +38,12 @@ Public Class FrmAktivierungsAssistentTest
         ' message loop of this thread (pumped by Application.DoEvents).
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim l_Form As New FrmAktivierungsAssistent("Aktivierung", Nothing, "GalnelioTest", "Galnelio", "1.0", Now, 20, False, Function(p_Text) p_Text)
+        ' The handlers showFrmAktivierungsAssistent attaches (the web shop is left out).
+        AddHandler l_Form.SaveFaxToGetActivationCode, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SaveFaxToGetActivationCode
+        AddHandler l_Form.SendEmailToGetActivationCode, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SendEmailToGetActivationCode
+        AddHandler l_Form.StartOfflineActivation, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_StartOfflineAktivierung
+        AddHandler l_Form.WeiterTesten, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_WeiterTesten
+        AddHandler l_Form.SaveSerienNummer, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SaveSerienNummer
         l_Form.Show()
         Application.DoEvents()
         Return l_Form
@@ -105,6 +111,27 @@ Public Class FrmAktivierungsAssistentTest
         Finally
             ModMsgBox.initMsgBox(Nothing, Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnforderungPerFax_schreibtTextdatei()
+        Dim l_Datei As String = NeueDatei(".txt")
+        Using l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+            Ctrl(Of RadioButton)(l_Form, "radioAktivierungscodeAnfordern").Checked = True
+            Weiter(l_Form)
+            Ctrl(Of RadioButton)(l_Form, "radioAnforderungPerFax").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentEingabeSeriennummer)(Seite(l_Form))
+            Ctrl(Of TextBox)(l_Form, "tbSeriennummer").Text = "SN-4711-0815"
+            Weiter(l_Form)
+            Assert.Equal("AssistentAnforderungPerFax", Seite(l_Form).GetType().Name)
+            Ctrl(Of TextBox)(l_Form, "tbSpeicherort").Text = l_Datei
+            Ctrl(Of CheckBox)(l_Form, "cbFaxVorlageAnzeigen").Checked = False
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentAnforderungErfolgreich)(Seite(l_Form))
+        End Using
+        Assert.Contains("SN-4711-0815", IO.File.ReadAllText(l_Datei))
+        IO.File.Delete(l_Datei)
     End Sub
 
     <Fact>
