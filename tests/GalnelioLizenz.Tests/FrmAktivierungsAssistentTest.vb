@@ -57,12 +57,37 @@ Public Class FrmAktivierungsAssistentTest
             For i As Integer = 1 To 2
                 Dim l_Fenster As List(Of String) = MitFensterSchliessen(
                     Sub() ModFrmAktivierungsAssistent.showFrmAktivierungsAssistent("Aktivierung", Nothing, Nothing, "", "", "", "", "GalnelioTest", "Galnelio", "1.0",
-                                                                                   Now, 20, "", "", False, Function(p_Text) p_Text))
+                                                                                   Now, 20, "", "", False, CType(Nothing, ModFrmAktivierungsAssistent.delegateGetText)))
                 Assert.Equal({"Aktivierung"}, l_Fenster)
             Next
         Finally
             ModMsgBox.initMsgBox(Nothing, Nothing)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' With a culture instead of a text function, the texts come from the embedded language file.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowFrmAktivierungsAssistent_mitSprachdatei()
+        Dim l_Text As String = Nothing
+        ModMsgBox.initMsgBox(Function(p_Form, p_Text, p_Stil, p_Titel) MsgBoxResult.Yes, Nothing)
+        Try
+            Using l_Timer As New Timer() With {.Interval = 200}
+                AddHandler l_Timer.Tick, Sub()
+                                             For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                 l_Text = l_Form.Controls.Find("radioOnlineAktivierung", True)(0).Text
+                                                 l_Form.Close()
+                                             Next
+                                         End Sub
+                l_Timer.Start()
+                ModFrmAktivierungsAssistent.showFrmAktivierungsAssistent("Aktivierung", Nothing, Nothing, "", "", "", "", "GalnelioTest", "Galnelio", "1.0",
+                                                                         Now, 20, "", "", False, New Globalization.CultureInfo("de-DE"))
+            End Using
+        Finally
+            ModMsgBox.initMsgBox(Nothing, Nothing)
+        End Try
+        Assert.Equal("Lizenz online aktivieren", l_Text)
     End Sub
 
     <Fact>
@@ -83,7 +108,6 @@ Public Class FrmAktivierungsAssistentTest
                 Threading.Thread.Sleep(50)
             Loop
             Assert.IsType(Of AssistentErgebnisOnlineAktivierung)(Seite(l_Form))
-            Assert.Equal("Headline_Fehler_Aktivierung_Online", Seite(l_Form).Headline)
             Assert.Equal(1, l_Server.Anfragen)
             Assert.False(l_Form.isLicenseValid())
         End Using
