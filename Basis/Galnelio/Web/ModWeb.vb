@@ -9,7 +9,7 @@ Namespace Galnelio.Web
         ''' Adresse, gegen die eine nicht absolute URL aufgelöst wird (die Serveradressen des Programms sind
         ''' verborgen). Einstellung "ServerAdresse" in den appSettings der .config des Programms, sonst dieser Rechner.
         ''' </summary>
-        Public Function getServerAdresse() As String
+        Private Function getServerAdresse() As String
             Dim l_Adresse As String = System.Configuration.ConfigurationManager.AppSettings("ServerAdresse")
             If String.IsNullOrEmpty(l_Adresse) Then l_Adresse = "http://127.0.0.1:8765/"
             Return l_Adresse
