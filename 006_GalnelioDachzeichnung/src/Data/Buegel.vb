@@ -202,11 +202,21 @@ Namespace Data
         End Sub
 
         ''' <summary>
+        ''' Copy of p_Buegel.
+        ''' </summary>
+        Public Sub New(ByVal p_Buegel As Buegel)
+            MyBase.New(p_Buegel)
+            m_positionInCM = p_Buegel.m_positionInCM
+            m_BuegelSize = p_Buegel.m_BuegelSize
+            m_BuegelVariante = p_Buegel.m_BuegelVariante
+        End Sub
+
+        ''' <summary>
         ''' Sehr leicht es fest zustellen, wenn die Objekttypen nicht stimmen. Somit können wir spielend auf  den Quelldatentyp casten.
         ''' </summary>
         Public Overrides Function Equals(ByVal p_Obj As Object) As Boolean
 
-            Return Rail.Equals(Me, p_Obj)
+            Return Buegel.Equals(Me, p_Obj)
 
         End Function
 

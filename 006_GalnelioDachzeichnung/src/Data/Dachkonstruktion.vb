@@ -91,6 +91,14 @@ Namespace Data
 
         End Sub
 
+        ''' <summary>
+        ''' Copy of p_Dachkonstruktion.
+        ''' </summary>
+        Public Sub New(ByVal p_Dachkonstruktion As Dachkonstruktion)
+            MyBase.New(p_Dachkonstruktion)
+            m_ArtDerDachkonstruktion = p_Dachkonstruktion.m_ArtDerDachkonstruktion
+        End Sub
+
 
 #End Region
 
@@ -108,7 +116,7 @@ Namespace Data
             Dim tmpObjectA As Dachkonstruktion = DirectCast(objA, Dachkonstruktion)
             Dim tmpObjectB As Dachkonstruktion = DirectCast(objB, Dachkonstruktion)
 
-            If Typ.Base.Equals(tmpObjectA.ArtDerDachkonstruktion, tmpObjectB.ArtDerDachkonstruktion) Then
+            If Galnelio.Typ.Base.Equals(tmpObjectA.ArtDerDachkonstruktion, tmpObjectB.ArtDerDachkonstruktion) Then
                 Return True
             End If
 

@@ -122,6 +122,17 @@ Public Partial Class Kabel
     End Property
 #End Region
 
+    ''' <summary>
+    ''' Copy of p_Kabel, with its own list of points.
+    ''' </summary>
+    Sub New(ByVal p_Kabel As Kabel)
+        MyBase.New(p_Kabel)
+        m_FormDesKabels = p_Kabel.m_FormDesKabels
+        m_wieWurdeKabelangelegt = p_Kabel.m_wieWurdeKabelangelegt
+        If p_Kabel.m_listeVerlaufKabel_mm IsNot Nothing Then m_listeVerlaufKabel_mm = New Generic.List(Of PointF)(p_Kabel.m_listeVerlaufKabel_mm)
+        m_laengeKabel_cm = p_Kabel.m_laengeKabel_cm
+    End Sub
+
     Sub New(ByVal p_FormDesKabels As enumFormDesKabels, ByVal p_wieWurdeKabelangelegt As enumAnlegeArtDesKabels, ByVal p_listeVerlaufKabel_mm As Generic.List(Of Drawing.PointF), ByVal p_laengeKabel_cm As Double)
         Me.FormDesKabels = p_FormDesKabels
         m_wieWurdeKabelangelegt = p_wieWurdeKabelangelegt

@@ -7,6 +7,20 @@ Namespace Data
         Private m_ModulfeldId As Integer
         Private m_RafterId As Integer
         Private m_RoofbeamId As Integer
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Copy of p_RafterPoint.
+        ''' </summary>
+        Public Sub New(ByVal p_RafterPoint As RafterPoint)
+            MyBase.New(p_RafterPoint)
+            m_ModulfeldId = p_RafterPoint.m_ModulfeldId
+            m_RafterId = p_RafterPoint.m_RafterId
+            m_RoofbeamId = p_RafterPoint.m_RoofbeamId
+        End Sub
         Public Overrides Function GetSchema() As XmlSchema
             Return Nothing
         End Function

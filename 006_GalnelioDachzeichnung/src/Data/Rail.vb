@@ -236,6 +236,13 @@ Namespace Data
       End Get
     End Property
 
+    ''' <summary>
+    ''' Copy of p_Rail.
+    ''' </summary>
+    Public Sub New(p_Rail As Rail)
+      Me.New(p_Rail, p_Rail.m_positionInCM, p_Rail.m_RafterID, p_Rail.m_RoofbeamID, p_Rail.m_RailSize, p_Rail.m_ModulfeldIDList, p_Rail.m_ArtDerSchiene)
+    End Sub
+
     Public Sub New(p_item As Item,
                    p_positionInCM As PointF,
                    p_RafterID As Integer,

@@ -187,6 +187,17 @@ Partial Public Class Verblechung
         MyBase.New()
     End Sub
 
+    ''' <summary>
+    ''' Copy of p_Verblechung with its own list of module IDs.
+    ''' </summary>
+    Public Sub New(ByVal p_Verblechung As Verblechung)
+        MyBase.New(p_Verblechung)
+        m_positionInCM = p_Verblechung.m_positionInCM
+        m_ArtDerVerblechungSize = p_Verblechung.m_ArtDerVerblechungSize
+        m_ArtDerVerblechung = p_Verblechung.m_ArtDerVerblechung
+        If p_Verblechung.m_ModulIDs IsNot Nothing Then m_ModulIDs = New List(Of Integer)(p_Verblechung.m_ModulIDs)
+    End Sub
+
     Public Sub New(p_item As Item, ByVal p_positionInCM As PointF, ByVal p_BuegelSize As SizeF, ByVal p_ArtDerVerblechung As ArtDerVerblechung, ByVal p_ModulIDS As List(Of Integer))
         MyBase.New(p_item)
         ' The point is copied into a new PointF, so later changes to the caller's value do not
@@ -202,7 +213,7 @@ Partial Public Class Verblechung
 #End Region
 
     Public Overloads Overrides Function Equals(p_Obj As Object) As Boolean
-        Return Rail.Equals(Me, p_Obj)
+        Return Verblechung.Equals(Me, p_Obj)
     End Function
 
     ''' <summary>

@@ -84,7 +84,8 @@ Namespace Galnelio.Helper
 
         ''' <summary>
         ''' Liest, was AddPointFArrayToXML in ein umschließendes Element geschrieben hat. Der Reader
-        ''' steht auf dem umschließenden Element und steht danach hinter ihm. Ohne Punkte Nothing.
+        ''' steht auf dem umschließenden Element und steht danach hinter ihm. Ohne Element Point
+        ''' Nothing, mit Count 0 eine leere Liste.
         ''' </summary>
         Public Function XMLtoPointFArray(ByVal p_reader As XmlReader) As List(Of PointF)
             Dim l_data As List(Of PointF) = Nothing
@@ -97,7 +98,10 @@ Namespace Galnelio.Helper
             Do Until p_reader.LocalName = l_element And p_reader.NodeType = XmlNodeType.EndElement
                 If p_reader.NodeType <> XmlNodeType.Element Then
                     If Not p_reader.Read() Then Return l_data
-                ElseIf p_reader.LocalName = "Point" AndAlso Not p_reader.IsEmptyElement Then
+                ElseIf p_reader.LocalName = "Point" AndAlso p_reader.IsEmptyElement Then
+                    l_data = New List(Of PointF)
+                    p_reader.Skip()
+                ElseIf p_reader.LocalName = "Point" Then
                     l_data = New List(Of PointF)
                     p_reader.ReadStartElement("Point")
                     Do Until p_reader.LocalName = "Point" And p_reader.NodeType = XmlNodeType.EndElement

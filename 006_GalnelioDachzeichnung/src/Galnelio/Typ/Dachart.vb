@@ -49,23 +49,23 @@ Public Class Dachart
     End Sub
 
     Shared Sub New()
-        SATTELDACH = New Dachart(My.Resources.DACH_SATTELDACH)
-        PULTDACH = New Dachart(My.Resources.DACH_PULTDACH)
-        WALMDACH = New Dachart(My.Resources.DACH_WALMDACH)
-        SCHLEPPDACH = New Dachart(My.Resources.DACH_SCHLEPPDACH)
-        DREIECKDACH = New Dachart(My.Resources.DACH_DREIECKDACH)
-        FASSADE = New Dachart(My.Resources.DACH_FASSADE)
+        SATTELDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_SATTELDACH)
+        PULTDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_PULTDACH)
+        WALMDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_WALMDACH)
+        SCHLEPPDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_SCHLEPPDACH)
+        DREIECKDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_DREIECKDACH)
+        FASSADE = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_FASSADE)
 
         funcGetText = AddressOf Sprache.Sprache.getText
 
         #If Not SCHNUPPER Then
         ' Under SCHNUPPER this field stays Nothing. Comparing against it then yields False,
         ' because Equals returns False when only one side is Nothing.
-        KRUEPPELWALMDACH = New Dachart(My.Resources.DACH_KRUEPPELWALMDACH)
+        KRUEPPELWALMDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_KRUEPPELWALMDACH)
         #End If
 
         #If Not SCHNUPPER Then
-        FLACHDACH = New Dachart(My.Resources.DACH_FLACHDACH)
+        FLACHDACH = New Dachart(Global.Galnelio.Dachzeichnung.My.Resources.DACH_FLACHDACH)
         #End If
     End Sub
 
@@ -113,7 +113,7 @@ Public Class Dachart
 
                 If reader.NodeType = XmlNodeType.Element Then
                     Select Case reader.LocalName
-                        Case My.Resources.XML_ATTRIBUT_TEXTKEY : m_TextKey = reader.ReadElementString()
+                        Case Global.Galnelio.Dachzeichnung.My.Resources.XML_ATTRIBUT_TEXTKEY : m_TextKey = reader.ReadElementString()
                         ' Unknown child elements are read past so the loop can reach the closing
                         ' tag.
                         Case Else : reader.ReadElementString()
@@ -133,7 +133,7 @@ Public Class Dachart
     End Sub
 
     Public Sub WriteXml(ByVal writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
-        writer.WriteElementString(My.Resources.XML_ATTRIBUT_TEXTKEY, m_TextKey)
+        writer.WriteElementString(Global.Galnelio.Dachzeichnung.My.Resources.XML_ATTRIBUT_TEXTKEY, m_TextKey)
     End Sub
 
 

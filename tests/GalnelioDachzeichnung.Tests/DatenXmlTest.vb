@@ -1,0 +1,57 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Xml
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports Xunit
+
+Public Class DatenXmlTest
+
+    Private Shared Function Speichern(p_Name As String, p_Item As Item) As String
+        Dim text As New StringWriter()
+        Using writer As XmlWriter = XmlWriter.Create(text)
+            writer.WriteStartElement(p_Name)
+            p_Item.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Return text.ToString()
+    End Function
+
+    Private Shared Sub Lesen(p_Xml As String, p_Item As Item)
+        Using reader As XmlReader = XmlReader.Create(New StringReader(p_Xml))
+            reader.MoveToContent()
+            p_Item.ReadXml(reader)
+        End Using
+    End Sub
+
+    ' A cable laid by hand with three waypoints and a length, saved and read back, equals the
+    ' original: form and kind by enum name, points through the point list, ID and name as Item.
+    <Fact>
+    Public Sub Kabel_SpeichernUndLesen()
+        Dim kabel As New Kabel(enumFormDesKabels.BogenNachOben, enumAnlegeArtDesKabels.Benutzerdefiniert,
+                               New List(Of PointF) From {New PointF(10, 20), New PointF(10.5F, 80), New PointF(60, 80)}, 123.5)
+        kabel.ID = 7
+        kabel.Name = "Strang 1"
+
+        Dim gelesen As New Kabel(enumFormDesKabels.keine, enumAnlegeArtDesKabels.Automatisch, Nothing, 0)
+        Lesen(Speichern("Kabel", kabel), gelesen)
+
+        Assert.True(Kabel.Equals(kabel, gelesen))
+        Assert.Equal(3, gelesen.listeVerlaufKabel_mm.Count)
+        Assert.Equal(New PointF(10.5F, 80), gelesen.listeVerlaufKabel_mm(1))
+    End Sub
+
+    ' A roof corner keeps its ID and its direct position: the position is written under its own
+    ' names, so reading it back does not overwrite the ID.
+    <Fact>
+    Public Sub Dachpunkt_SpeichernUndLesen()
+        Dim punkt As New RoofPoint(3, "", New PointF(4500, 2750))
+
+        Dim gelesen As New RoofPoint()
+        Lesen(Speichern("RoofPoint", punkt), gelesen)
+
+        Assert.Equal(3, gelesen.ID)
+        Assert.Equal(New PointF(4500, 2750), gelesen.DirektePosition_mm)
+        Assert.True(RoofPoint.Equals(punkt, gelesen))
+    End Sub
+End Class
