@@ -1,0 +1,233 @@
+Imports System.Xml
+Imports System.Xml.Serialization
+Imports Galnelio.Datentypen
+
+Namespace Galnelio.Artikel
+
+    ''' <summary>
+    ''' Grundklasse aller Artikel der Stücklisten und Datenbanken: Nummer, Hersteller, Texte,
+    ''' Einheit, Preis, Bild und Versionsstand. Die abgeleiteten Artikel lesen ihre eigenen Elemente
+    ''' in ReadXmlSelect und geben die übrigen an diese Klasse weiter.
+    ''' </summary>
+    <DebuggerDisplay("{Artikelnummer}")>
+    Public Class Artikel
+        Implements IXmlSerializable
+
+        Public Property Artikelnummer As String = String.Empty
+        Public Property BestellNummer As String = String.Empty
+        Public Property Hersteller As String = String.Empty
+        Public Property HerstellerID As String = String.Empty
+        Public Property HerstellerWeb As String = String.Empty
+        Public Property Beschreibung1 As ArtikelText = New ArtikelText()
+        Public Property Beschreibung2 As ArtikelText = New ArtikelText()
+        Public Property Einheit As Galnelio.Typ.Unit = Galnelio.Typ.Unit.STUECK
+        Public Property Verpackungseinheit As Decimal = 1D
+        Public Property Preis As Decimal
+        Public Property Image As System.Drawing.Image
+        Public Property UpdateDatum As Date = Date.Now
+        Public Property VersionsNummer As Integer
+        Public Property VersionsZusatzNummer As Integer
+        Public Property IstEigenerArtikel As Boolean
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Setzt die Werte des neuen Artikels.
+        ''' </summary>
+        Protected Sub init()
+            Artikelnummer = String.Empty
+            BestellNummer = String.Empty
+            Hersteller = String.Empty
+            HerstellerID = String.Empty
+            HerstellerWeb = String.Empty
+            Beschreibung1 = New ArtikelText()
+            Beschreibung2 = New ArtikelText()
+            Einheit = Galnelio.Typ.Unit.STUECK
+            Verpackungseinheit = 1D
+            Preis = 0D
+            Image = Nothing
+            UpdateDatum = Date.Now
+            VersionsNummer = 0
+            VersionsZusatzNummer = 0
+            IstEigenerArtikel = False
+        End Sub
+
+        ''' <summary>
+        ''' Der Text der ersten Beschreibung in der aktuellen Sprache.
+        ''' </summary>
+        Public Overridable Function getBeschreibung1() As String
+            If Beschreibung1 Is Nothing Then Return String.Empty
+            Return Beschreibung1.getArtikelText()
+        End Function
+
+        Public Overrides Function ToString() As String
+            Return getBeschreibung1()
+        End Function
+
+#Region "Kopieren"
+
+        Public Overridable Function Copy() As Object
+            Dim result As Object = Activator.CreateInstance(Me.GetType())
+            Me.CopyTo(result, False)
+            Return result
+        End Function
+
+        ''' <summary>
+        ''' Kopiert die Eigenschaften dieser Klasse auf p_obj; die abgeleiteten Artikel kopieren ihre
+        ''' eigenen, wenn p_onlyBaseClass nicht gesetzt ist.
+        ''' </summary>
+        Public Overridable Sub CopyTo(ByRef p_obj As Object, ByVal p_onlyBaseClass As Boolean)
+            Dim ziel As Artikel = TryCast(p_obj, Artikel)
+            If ziel Is Nothing Then Return
+            ziel.Artikelnummer = Me.Artikelnummer
+            ziel.BestellNummer = Me.BestellNummer
+            ziel.Hersteller = Me.Hersteller
+            ziel.HerstellerID = Me.HerstellerID
+            ziel.HerstellerWeb = Me.HerstellerWeb
+            ziel.Beschreibung1 = If(Me.Beschreibung1 Is Nothing, Nothing, Me.Beschreibung1.Copy())
+            ziel.Beschreibung2 = If(Me.Beschreibung2 Is Nothing, Nothing, Me.Beschreibung2.Copy())
+            ziel.Einheit = Me.Einheit
+            ziel.Verpackungseinheit = Me.Verpackungseinheit
+            ziel.Preis = Me.Preis
+            ziel.Image = Me.Image
+            ziel.UpdateDatum = Me.UpdateDatum
+            ziel.VersionsNummer = Me.VersionsNummer
+            ziel.VersionsZusatzNummer = Me.VersionsZusatzNummer
+            ziel.IstEigenerArtikel = Me.IstEigenerArtikel
+        End Sub
+
+#End Region
+
+#Region "Vergleich"
+
+        ''' <summary>
+        ''' Gleich sind Artikel mit gleicher Nummer, gleichem Hersteller und gleicher Versionsnummer.
+        ''' </summary>
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Dim other As Artikel = TryCast(obj, Artikel)
+            If other Is Nothing Then Return False
+            Return String.Equals(Artikelnummer, other.Artikelnummer) AndAlso
+                   String.Equals(Hersteller, other.Hersteller) AndAlso
+                   VersionsNummer = other.VersionsNummer AndAlso
+                   VersionsZusatzNummer = other.VersionsZusatzNummer
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return If(Artikelnummer, String.Empty).GetHashCode() Xor If(Hersteller, String.Empty).GetHashCode()
+        End Function
+
+#End Region
+
+#Region "XML"
+
+        Public Overridable Function GetSchema() As Schema.XmlSchema Implements IXmlSerializable.GetSchema
+            Return Nothing
+        End Function
+
+        Public Overridable Sub ReadXml(ByVal p_reader As XmlReader) Implements IXmlSerializable.ReadXml
+            If p_reader.IsEmptyElement Then
+                p_reader.ReadElementString()
+                Return
+            End If
+            Dim rootElement As String = p_reader.LocalName
+            p_reader.ReadStartElement(rootElement)
+            Do Until p_reader.LocalName = rootElement AndAlso p_reader.NodeType = XmlNodeType.EndElement
+                If p_reader.NodeType = XmlNodeType.Element Then
+                    If Not Me.ReadXmlSelect(p_reader) Then
+                        p_reader.Skip()
+                    End If
+                ElseIf Not p_reader.Read() Then
+                    Return
+                End If
+            Loop
+            p_reader.ReadEndElement()
+        End Sub
+
+        ''' <summary>
+        ''' Liest das Element, auf dem der Reader steht, wenn es zu dieser Klasse gehört, und gibt
+        ''' dann True zurück; der Reader steht danach hinter dem Element.
+        ''' </summary>
+        Public Overridable Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
+            Select Case p_reader.LocalName
+                Case "Artikelnummer"
+                    Artikelnummer = p_reader.ReadElementString()
+                Case "BestellNummer"
+                    BestellNummer = p_reader.ReadElementString()
+                Case "Hersteller"
+                    Hersteller = p_reader.ReadElementString()
+                Case "HerstellerID"
+                    HerstellerID = p_reader.ReadElementString()
+                Case "HerstellerWeb"
+                    HerstellerWeb = p_reader.ReadElementString()
+                Case "Beschreibung1"
+                    Beschreibung1 = New ArtikelText()
+                    Beschreibung1.ReadXml(p_reader)
+                Case "Beschreibung2"
+                    Beschreibung2 = New ArtikelText()
+                    Beschreibung2.ReadXml(p_reader)
+                Case "Einheit"
+                    Einheit = New Galnelio.Typ.Unit()
+                    Einheit.ReadXml(p_reader)
+                Case "Verpackungseinheit"
+                    Verpackungseinheit = XmlConvert.ToDecimal(p_reader.ReadElementString())
+                Case "Preis"
+                    Preis = XmlConvert.ToDecimal(p_reader.ReadElementString())
+                Case "Image"
+                    Dim bytes As Byte() = Convert.FromBase64String(p_reader.ReadElementString())
+                    Image = If(bytes.Length = 0, Nothing, System.Drawing.Image.FromStream(New IO.MemoryStream(bytes)))
+                Case "UpdateDatum"
+                    UpdateDatum = XmlConvert.ToDateTime(p_reader.ReadElementString(), XmlDateTimeSerializationMode.RoundtripKind)
+                Case "VersionsNummer"
+                    VersionsNummer = XmlConvert.ToInt32(p_reader.ReadElementString())
+                Case "VersionsZusatzNummer"
+                    VersionsZusatzNummer = XmlConvert.ToInt32(p_reader.ReadElementString())
+                Case "IstEigenerArtikel"
+                    IstEigenerArtikel = XmlConvert.ToBoolean(p_reader.ReadElementString())
+                Case Else
+                    Return False
+            End Select
+            Return True
+        End Function
+
+        Public Overridable Sub WriteXml(ByVal p_writer As XmlWriter) Implements IXmlSerializable.WriteXml
+            p_writer.WriteElementString("Artikelnummer", Artikelnummer)
+            p_writer.WriteElementString("BestellNummer", BestellNummer)
+            p_writer.WriteElementString("Hersteller", Hersteller)
+            p_writer.WriteElementString("HerstellerID", HerstellerID)
+            p_writer.WriteElementString("HerstellerWeb", HerstellerWeb)
+            If Beschreibung1 IsNot Nothing Then
+                p_writer.WriteStartElement("Beschreibung1")
+                Beschreibung1.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
+            If Beschreibung2 IsNot Nothing Then
+                p_writer.WriteStartElement("Beschreibung2")
+                Beschreibung2.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
+            If Einheit IsNot Nothing Then
+                p_writer.WriteStartElement("Einheit")
+                Einheit.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
+            p_writer.WriteElementString("Verpackungseinheit", XmlConvert.ToString(Verpackungseinheit))
+            p_writer.WriteElementString("Preis", XmlConvert.ToString(Preis))
+            If Image IsNot Nothing Then
+                Using ms As New IO.MemoryStream()
+                    Image.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+                    p_writer.WriteElementString("Image", Convert.ToBase64String(ms.ToArray()))
+                End Using
+            End If
+            p_writer.WriteElementString("UpdateDatum", XmlConvert.ToString(UpdateDatum, XmlDateTimeSerializationMode.RoundtripKind))
+            p_writer.WriteElementString("VersionsNummer", XmlConvert.ToString(VersionsNummer))
+            p_writer.WriteElementString("VersionsZusatzNummer", XmlConvert.ToString(VersionsZusatzNummer))
+            p_writer.WriteElementString("IstEigenerArtikel", XmlConvert.ToString(IstEigenerArtikel))
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace

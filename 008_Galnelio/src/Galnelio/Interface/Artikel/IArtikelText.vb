@@ -1,0 +1,15 @@
+Namespace Galnelio.Interface.Artikel
+
+    ''' <summary>
+    ''' Mehrsprachiger Text eines Artikels: die Bezeichnung in der aktuellen Sprache.
+    ''' </summary>
+    Public Interface IArtikelText
+        Inherits System.Xml.Serialization.IXmlSerializable
+
+        Property Bezeichnung As String
+
+        Function getArtikelText() As String
+
+    End Interface
+
+End Namespace
