@@ -74,6 +74,12 @@ Namespace BedarfsListe
             m_Verpackungseinheit = 0
         End Sub
 
+        Public Sub New(ByVal p_ID As Integer, ByVal p_Anzahl As Integer, ByVal p_Verpackungseinheit As Decimal)
+            m_ID = p_ID
+            m_Anzahl = p_Anzahl
+            m_Verpackungseinheit = p_Verpackungseinheit
+        End Sub
+
         Public Function Copy() As BedarfslisteItem
             Return New BedarfslisteItem(m_ID, m_Anzahl, m_Verpackungseinheit)
         End Function
