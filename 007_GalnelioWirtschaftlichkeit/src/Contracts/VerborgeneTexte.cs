@@ -27,3 +27,20 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         }
     }
 }
+
+namespace Galnelio.Wirtschaftlichkeit.Data
+{
+    /// <summary>
+    /// Stands for the lookup of the code's hidden strings. It decodes nothing: the number is
+    /// returned as text.
+    /// </summary>
+    public class GalnelioMessages
+    {
+        public static readonly GalnelioMessages Default = new GalnelioMessages();
+
+        public string GetString(int p_Nummer)
+        {
+            return p_Nummer.ToString();
+        }
+    }
+}

@@ -12,7 +12,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// (so there may be an address belonging exclusively to a specific person
     /// of a firm) and a street, a zip code and a city.
     /// </summary>
-    public class Address : DocData
+    public partial class Address : DocData
     {
         public Address(DocData parent, bool isDemo)
             : base(parent)

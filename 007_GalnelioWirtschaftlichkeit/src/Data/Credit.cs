@@ -5,7 +5,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 	/// <summary>
 	/// Die Kreditdaten
 	/// </summary>
-	public class Credit : Galnelio.Wirtschaftlichkeit.Data.DocData, Galnelio.Wirtschaftlichkeit.Data.IDocDataChange {
+	public partial class Credit : Galnelio.Wirtschaftlichkeit.Data.DocData, Galnelio.Wirtschaftlichkeit.Data.IDocDataChange {
 		/// <summary>
 		/// Kopie eines Kredits; Kondition und Variante werden geteilt
 		/// </summary>

@@ -9,7 +9,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// <summary>
 	/// stores Credit related formals
 	/// </summary>
-	public class CreditCondition : DocData
+	public partial class CreditCondition : DocData
 	{
 		public CreditCondition(DocData parent)
 			: base(parent)

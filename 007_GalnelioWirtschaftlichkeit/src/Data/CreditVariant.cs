@@ -1,6 +1,6 @@
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
-	public class CreditVariant : DocData
+	public partial class CreditVariant : DocData
 	{
 		public CreditVariant(DocData parent)
 			: base(parent)

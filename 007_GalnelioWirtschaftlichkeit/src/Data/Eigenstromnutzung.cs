@@ -4,7 +4,7 @@ using System.Xml;
 using System.Collections;
 
 namespace Galnelio.Wirtschaftlichkeit.Data {
-	public class Eigenstromnutzung : DocData {
+	public partial class Eigenstromnutzung : DocData {
 		public Eigenstromnutzung(DocData parent)
 			: base(parent)
 		{
@@ -73,7 +73,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 
 				switch (KostenArtNetzbezug) {
 					case EnumKosten.brutto:
-						result = (m_KostenNetzbezugsstrom * 119) / 100;
+						result = (m_KostenNetzbezugsstrom * 100) / 119;
 						break;
 					case EnumKosten.netto:
 						result = m_KostenNetzbezugsstrom;
@@ -99,7 +99,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 
 				switch (KostenArtNetzbezug) {
 					case EnumKosten.netto:
-						result = (m_KostenNetzbezugsstrom * 100) / 119;
+						result = (m_KostenNetzbezugsstrom * 119) / 100;
 						break;
 					case EnumKosten.brutto:
 						result = m_KostenNetzbezugsstrom;

@@ -5,7 +5,7 @@ using Galnelio.Wirtschaftlichkeit.Properties;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
-	public class Financing : DocData
+	public partial class Financing : DocData
 	{
 		public Financing(DocData parent)
 			: base(parent)

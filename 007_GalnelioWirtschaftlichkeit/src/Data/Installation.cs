@@ -8,7 +8,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// <summary>
     /// Installation, die die Solaranlage repräsentiert.
     /// </summary>
-    public class Installation : DocData
+    public partial class Installation : DocData
     {
         public Installation(DocData parent, bool isDemo)
             : base(parent)

@@ -9,7 +9,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// total or itemized costs. Every property setter marks the object modified and raises
     /// DataChanged, even when the value is unchanged.
     /// </summary>
-    public class InvestmentCosts : DocData
+    public partial class InvestmentCosts : DocData
     {
         public InvestmentCosts(DocData parent)
             : base(parent)

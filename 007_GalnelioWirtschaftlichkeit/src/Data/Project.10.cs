@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using System.IO;
 using Galnelio;
-using Galnelio.Helper;
 using Galnelio.Wirtschaftlichkeit.models;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
@@ -24,7 +23,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 this.Eigenstromnutzung.ReadToDoSelbstverbrauch() == false)
                 return 0;
             vergSumZuschlagEEGUmlageEigenstrom = 
-				this.PaymentZuschlag_FuerEEGUmlageUndEigenverbrauch(year);
+				this.get_PaymentZuschlag_FuerEEGUmlageUndEigenverbrauch(year);
             // Quota is a percentage, so it is divided by 100 first. Example: 30 % of 10,000 kWh at
             // (0.20 + 0.05) per kWh gives 0.3 * 10,000 * 0.25 = 750.
             entnahmeStrom = ((this.DirektverbauchsQuote(year) /100)*this.Production(year)) *
@@ -46,7 +45,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             // The difference between the feed-in payment plus surcharge and the self-use rate per
             // kWh.
             decimal vergSumZuschlagEEGUmlageEigenstrom =
-				this.PaymentZuschlag_FuerEEGUmlageUndEigenverbrauch(year);
+				this.get_PaymentZuschlag_FuerEEGUmlageUndEigenverbrauch(year);
             return (this.Payment(year) + vergSumZuschlagEEGUmlageEigenstrom) -
                 this.VerguetungFuerEigennutzungProkWh();
         }

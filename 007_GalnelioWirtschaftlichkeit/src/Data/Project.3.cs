@@ -3,7 +3,6 @@ using System.Runtime.CompilerServices;
 using System.Text;
 using System.Windows.Forms;
 using System.Xml;
-using Galnelio.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
@@ -160,7 +159,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         public decimal Duration()
         {
             // The EEG duration is fixed at 20 years, whatever the installation says.
-            if (Installation.Duration == DurationType.EegDuration)
+            if (Installation.DurationType == DurationType.EegDuration)
                 return 20;
             // As a side effect, a non-positive duration resets MonthBegin to 1, which changes the
             // part-year shares in RunningCosts(int).
@@ -175,7 +174,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         public int MonthEnd()
         {
             // With MonthBegin 7 the last year ends in month 6. With MonthBegin 1 this gives 0.
-            if (Installation.Duration != DurationType.EegDuration)
+            if (Installation.DurationType != DurationType.EegDuration)
                 return Installation.MonthBegin - 1;
             else
                 return 12;

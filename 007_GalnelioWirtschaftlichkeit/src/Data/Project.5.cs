@@ -1,4 +1,3 @@
-using Galnelio.Helper;
 using Galnelio.Wirtschaftlichkeit.Data;
 
 namespace Galnelio.Wirtschaftlichkeit.Data {
@@ -7,7 +6,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
     public decimal InvestmentCostsGrossDirektverbrauch() {
       decimal costs = 0;
       switch (Installation.InvestmentCostType) {
-        case DataHelper.InvestmentCostType.Detailed:
+        case InvestmentCostType.Detailed:
           costs = Installation.ModuleCost + Installation.InverterCost + Installation.MountingCost + Installation.InstallationCost + Installation.GridConnectionCost + EinmaligeKostenDirektverbrauch() + Installation.PlantInsuranceCostOne;
           costs = costs * Tax.NetGrossFactor;
           if (Financing.EnableFinancing) {
@@ -16,7 +15,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
           // This is subtracted after the tax and financing factors, so it is never scaled by them.
           costs -= Installation.PEGAccountingCosts;
           break;
-        case DataHelper.InvestmentCostType.Total:
+        case InvestmentCostType.Total:
           costs = (Installation.PlantCost + EinmaligeKostenDirektverbrauch()) * Tax.NetGrossFactor;
           if (Financing.EnableFinancing) {
             costs = costs * Financing.FinancingFactor;
@@ -28,7 +27,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 
     public decimal InvestCostsWithoutSub() {
       // In the Detailed case, PEGAccountingCosts is added back onto InvestmentCosts().
-      return (Installation.InvestmentCostType == DataHelper.InvestmentCostType.Detailed ? InvestmentCosts() + Installation.PEGAccountingCosts : InvestmentCosts());
+      return (Installation.InvestmentCostType == InvestmentCostType.Detailed ? InvestmentCosts() + Installation.PEGAccountingCosts : InvestmentCosts());
     }
 
     public decimal InvestmentCosts() {
@@ -112,8 +111,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 
       decimal calcDepreciation;
 
-      switch (Tax.Depreciation) {
-        case DataHelper.DepreciationType.Linear:
+      switch (Tax.DepreciationType) {
+        case DepreciationType.Linear:
           calcDepreciation = InvestmentCosts() / Conv.ToDec(Tax.PlanYears);
           depreciation[0] = 0;
           residualValue[0] = InvestmentCosts();
@@ -154,7 +153,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
           residualValue[Tax.PlanYears + 1] = 0;
           break;
 
-        case DataHelper.DepreciationType.Declining:
+        case DepreciationType.Declining:
           calcDepreciation = Tax.DepreciationRate / 100;
           residualValue[0] = InvestmentCosts();
           depreciation[0] = 0;

@@ -182,7 +182,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                        
                         // Building-society payments are the negated PV of the credit from the
                         // starting month.
-                        Cost = -PV(credit, year, MonthBegin());
+                        Cost = -credit.GetBausparer(year, MonthBegin());
                         
                         break;
 
@@ -245,18 +245,18 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 return (false);
 
             /* calculate interest and annuity for the payment period */
-            iStep = credit.Variant.Interest / 100 * credit.Conditions.PaymentLimit;
+            iStep = credit.Variant.Interest / 100 * credit.Conditions.Payments;
             // The annuity only covers the months after the repayment delay, because no
             // amortisation falls within the delay.
-            annuity = PV(iStep, (credit.Variant.MonthPeriod - credit.Variant.MonthDelay) / credit.Conditions.PaymentLimit);
+            annuity = Annuity(iStep, (credit.Variant.MonthPeriod - credit.Variant.MonthDelay) / credit.Conditions.PaymentLimit);
 
             /* interest and annuity after the period lock */
             if (credit.Conditions.VariableInterest)
             {
-                iStepLater = iStep + credit.Conditions.NominalInterest / 100 * credit.Conditions.PaymentLimit;
+                iStepLater = iStep + credit.Conditions.NominalInterest / 100 * credit.Conditions.Payments;
                 // After the lock, repayment runs over the months left after both the lock and the
                 // delay, whichever ends later.
-                annuityLater = PV(iStepLater,
+                annuityLater = Annuity(iStepLater,
                     (credit.Variant.MonthPeriod - Math.Max(credit.Variant.PeriodLock, credit.Variant.MonthDelay)) / credit.Conditions.PaymentLimit);
             }
             lockTime = (int)(credit.Variant.PeriodLock / credit.Conditions.PaymentLimit);

@@ -1,5 +1,4 @@
 using System;
-using Galnelio.Helper;
 using Galnelio.Wirtschaftlichkeit.Properties;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
@@ -92,8 +91,9 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                     int my = ((int)(Math.Ceiling(((double)(x1)))));
                     if ((dy == 1))
                     {
-                        // The first repayment year is the year after Start.
-                        return 1;
+                        // The first repayment year is the year after Start; no period lies
+                        // before it.
+                        return 0;
                     }
                     else
                     {

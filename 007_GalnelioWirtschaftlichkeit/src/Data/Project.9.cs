@@ -1,4 +1,3 @@
-using Galnelio.Helper;
 using System;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
@@ -213,7 +212,14 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 
             }
 
-            return sum;
+            // The month values are weights, so the share of the year's yield is their part of
+            // the total of all twelve months.
+            decimal total = 0;
+            foreach (decimal month in monthProfit)
+            {
+                total += month;
+            }
+            return sum / total;
         }
 
 

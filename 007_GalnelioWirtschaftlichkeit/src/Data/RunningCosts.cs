@@ -9,7 +9,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 	/// Laufende Kosten
 	/// enthält Prozentwerte für laufende Kosten
 	/// </summary>
-	public class RunningCosts :DocData
+	public partial class RunningCosts :DocData
 	{
 		public RunningCosts(DocData parent)
 			: base(parent)

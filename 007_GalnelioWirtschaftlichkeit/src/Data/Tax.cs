@@ -4,7 +4,7 @@ using System.Collections;
 
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
-	public class Tax : DocData
+	public partial class Tax : DocData
 	{
 		public Tax(DocData parent)
 			: base(parent)

@@ -118,5 +118,11 @@ namespace Galnelio.Wirtschaftlichkeit.models
         double NetzeinspeisungInProzent { get; set; }
         double EigenverbrauchInProzent { get; set; }
         double DirektvermarktungInProzent { get; set; }
+        /// <summary>Anteil des Eigenverbrauchs</summary>
+        double ProzentSelbstVerbrauch { get; }
+        /// <summary>Anteil der Netzeinspeisung</summary>
+        double Prozent { get; }
+        /// <summary>Anteil, der nicht direkt vermarktet wird (Einspeisung und Eigenverbrauch)</summary>
+        double ProzentProduzierteEnergieKleiner10kWp { get; }
     }
 }

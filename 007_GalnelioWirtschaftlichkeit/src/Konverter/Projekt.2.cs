@@ -1,0 +1,20 @@
+namespace Galnelio.Wirtschaftlichkeit.Konverter
+{
+    public partial class Projekt
+    {
+        public Projekt()
+        {
+        }
+
+        /// <summary>Kopie eines Projekts; die Teile werden geteilt</summary>
+        public Projekt(Projekt p_Projekt)
+            : base(p_Projekt)
+        {
+            this.m_MarktintegrationsmodelBeruecksichtigen = p_Projekt.m_MarktintegrationsmodelBeruecksichtigen;
+            this.m_WirtBetriebskosten = p_Projekt.m_WirtBetriebskosten;
+            this.m_WirtFinanzierung = p_Projekt.m_WirtFinanzierung;
+            this.m_WirtProjektdaten = p_Projekt.m_WirtProjektdaten;
+            this.m_WirtEigenstromnutzung = p_Projekt.m_WirtEigenstromnutzung;
+        }
+    }
+}
