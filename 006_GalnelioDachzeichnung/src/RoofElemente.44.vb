@@ -18,9 +18,6 @@ Partial Public Class RoofElemente
 
 #Region "Variablen Disturbobjects"
 
-    ''' <summary>
-    ''' Auto-implemented and may be Nothing; each use here checks for Nothing first.
-    ''' </summary>
 
     ''' <summary>
     ''' Creates a roof obstacle control placed at p_position and returns it. It is not added to

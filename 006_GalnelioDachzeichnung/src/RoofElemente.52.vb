@@ -23,28 +23,6 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
 #Region "Properties"
 
-    ''' <summary>
-    ''' Die darstellenden Dachobjekte der Statikliste
-    ''' </summary>
-    ''' <remarks></remarks>
-    ''' <summary>
-    ''' Die Ueber- oder UnterKonstruktion.
-    ''' </summary>
-    ''' <remarks></remarks>
-    ''' <summary>
-    ''' Darzustellende Schienen.
-    ''' </summary>
-    ''' <remarks></remarks>
-    ''' <summary>
-    ''' Die Punkte an denen die Sparren, Pfetten oder Statikträger geschnitten werden.
-    ''' </summary>
-    ''' <remarks></remarks>
-
-    ''' <summary>
-    ''' Auflistung der Störungsobjekte (Schornsteine, Dachfenster, Kamine...) die nicht bedeckt werden können.
-    ''' </summary>
-    ''' <remarks></remarks>
-
 #End Region
 
 #Region "Synchrone Funktion um nach einer Grunddachkonstruktion unter den verwendeten Modulen zu suchen"

@@ -7,9 +7,6 @@ Partial Public Class RoofElemente
 
 #Region "Grenzbereich"
 
-	''' <summary>
-	''' Liste vom Typ Störobjekt
-	''' </summary>
 
 #End Region
 
