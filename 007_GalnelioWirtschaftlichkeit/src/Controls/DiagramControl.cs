@@ -9,7 +9,7 @@ using Galnelio.Wirtschaftlichkeit.Diagram;
 
 namespace Galnelio.Wirtschaftlichkeit.Controls
 {
-	public class DiagramControl : DocDataControl
+	public partial class DiagramControl : DocDataControl
 	{
 		#region » fields «
 		private Container components;

@@ -64,7 +64,14 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
                 financePlan.Project = value;
                 resultPlan.Project = value;
                 liquidityPlan.Project = value;
-                if (project != null) project.Doc.AddControl(this);
+                if (project != null)
+                {
+                    // Like the diagrams, the plans show year 0 through the project's last year.
+                    financePlan.YearEnd = project.LastYear;
+                    resultPlan.YearEnd = project.LastYear;
+                    liquidityPlan.YearEnd = project.LastYear;
+                    project.Doc.AddControl(this);
+                }
                 Repaint();
             }
         }

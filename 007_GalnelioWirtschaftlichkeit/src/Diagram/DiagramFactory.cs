@@ -18,6 +18,12 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             StdDiagram ret = new StdDiagram();
             #region "Einfaches Rahmen ..."
 
+            // Frame: title on top, plot area on the left, legend to its right.
+            ret.diagramSize = new Size(800, 500);
+            ret.rectTitle = new RectangleF(0, 0, 800, 30);
+            ret.rectDiagram = new Rectangle(70, 40, 540, 400);
+            ret.rectLegend = new Rectangle(630, 40, 170, 400);
+
             ret.brushTitle = new SolidBrush(Data.GuiSettings.ColorTitle);
             ret.brushAxisTitle = new SolidBrush(Data.GuiSettings.ColorStd);
             ret.brushUnit = new SolidBrush(Data.GuiSettings.ColorStd);
@@ -77,6 +83,12 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             StdDiagram ret = new StdDiagram();
             #region "Einfaches Rahmen ..."
 
+            // Frame for the printed page: title on top, plot area on the left, legend to its right.
+            ret.diagramSize = new Size(700, 450);
+            ret.rectTitle = new RectangleF(0, 0, 700, 30);
+            ret.rectDiagram = new Rectangle(70, 40, 450, 360);
+            ret.rectLegend = new Rectangle(540, 40, 160, 360);
+
             ret.brushTitle = new SolidBrush(Data.GuiSettings.ColorTitle);
             ret.brushAxisTitle = new SolidBrush(Data.GuiSettings.ColorStd);
             ret.brushUnit = new SolidBrush(Data.GuiSettings.ColorStd);
@@ -133,6 +145,12 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
         {
             PrintDiagram ret = new PrintDiagram();
             #region "Einfaches Rahmen ..."
+
+            // Frame for the printed page: title on top, plot area on the left, legend to its right.
+            ret.diagramSize = new Size(700, 450);
+            ret.rectTitle = new RectangleF(0, 0, 700, 30);
+            ret.rectDiagram = new Rectangle(70, 40, 450, 360);
+            ret.rectLegend = new Rectangle(540, 40, 160, 360);
 
             ret.brushTitle = new SolidBrush(Data.GuiSettings.ColorPrintTitle);
             ret.brushAxisTitle = new SolidBrush(Data.GuiSettings.ColorPrintStd);

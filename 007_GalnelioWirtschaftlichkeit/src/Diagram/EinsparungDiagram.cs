@@ -85,7 +85,7 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
 						// Avoided purchase costs are shown net of the levy deductions for the same
 						// year.
 						return this.Project.VermiedeneStrombezugskosten(year) 
-							- this.Project.EEGUmLAgeAbzuege(year);
+							- this.Project.get_EEGUmLAgeAbzuege(year);
 					}
 					return 0;
 				case 2:

@@ -526,8 +526,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                 }
                 ret.Installation.PaymentAfterEeg = this.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraum;
                 ret.Installation.PaymentDetail = new Hashtable();
-                // A stored per-year list is copied with keys starting at 0. The generated fallback
-                // below uses keys starting at 1.
+                // A stored per-year list is copied with keys starting at 0, and so is the generated
+                // fallback below: key 0 holds year 1, as Project.Payment reads it.
                 if ((this.WirtProjektdaten.Verguetungsdetail != null) && (this.WirtProjektdaten.Verguetungsdetail.Count != 0))
                 {
                     for (int num3 = 0; num3 < this.WirtProjektdaten.Verguetungsdetail.Count; num3++)
@@ -544,15 +544,15 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                     {
                         if (num3 <= this.WirtProjektdaten.EinspeiseverguetungManuellCombo)
                         {
-                            ret.Installation.PaymentDetail.Add(num3, this.WirtProjektdaten.EinspeiseverguetungManuell);
+                            ret.Installation.PaymentDetail.Add(num3 - 1, this.WirtProjektdaten.EinspeiseverguetungManuell);
                         }
                         else if (num3 <= (this.WirtProjektdaten.EinspeiseverguetungVoreinstellungenCombo + 1))
                         {
-                            ret.Installation.PaymentDetail.Add(num3, this.WirtProjektdaten.EinspeiseverguetungVoreinstellungen);
+                            ret.Installation.PaymentDetail.Add(num3 - 1, this.WirtProjektdaten.EinspeiseverguetungVoreinstellungen);
                         }
                         else if (num3 <= this.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraumCombo)
                         {
-                            ret.Installation.PaymentDetail.Add(num3, this.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraum);
+                            ret.Installation.PaymentDetail.Add(num3 - 1, this.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraum);
                         }
                     }
                 }

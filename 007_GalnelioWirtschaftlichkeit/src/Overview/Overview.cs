@@ -12,7 +12,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
     /// reached so far. A result of (-1, -1) for X and Y means the next column would not fit in the
     /// allowed width, so the current page is full.
     /// </summary>
-    public class Overview
+    public partial class Overview
     {
         #region Fields
 

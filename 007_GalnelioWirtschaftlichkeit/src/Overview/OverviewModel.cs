@@ -1,4 +1,5 @@
 using System.Collections;
+using System.Collections.Generic;
 
 namespace Galnelio.Wirtschaftlichkeit.Overview
 {
@@ -92,6 +93,14 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
         public void AddItem(OverviewItem item)
         {
             items.Add(item);
+        }
+
+        public void AddRange(IEnumerable<OverviewItem> newItems)
+        {
+            foreach (OverviewItem item in newItems)
+            {
+                items.Add(item);
+            }
         }
 
         public object GetItem(int index)

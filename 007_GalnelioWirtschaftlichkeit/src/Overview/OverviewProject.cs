@@ -43,9 +43,8 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             blocksHead = new ArrayList();
             blocksFoot = new ArrayList();
 
-            // Generate runs here before any project has been assigned, so an override must cope
-            // with the project field still being null at this point.
-            Generate();
+            // No project is assigned yet, so the lists stay empty until Project is set.
+            GenerateOverview();
         }
 
         /// <summary>
