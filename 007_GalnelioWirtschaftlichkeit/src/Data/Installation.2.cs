@@ -104,5 +104,35 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         public decimal RestPaymentFreeTime { get { return InvestmentCosts.Deconstruction; } }
 
         #endregion
+
+        #region Import
+
+        /// <summary>Baumonat und Baujahr: Monat und Jahr der Inbetriebnahme</summary>
+        public int MonthOfConstruction
+        {
+            get { return Month; }
+            set { Month = value; }
+        }
+
+        public int YearOfConstruction
+        {
+            get { return Year; }
+            set { Year = value; }
+        }
+
+        /// <summary>Leistung der Anlage in kWp</summary>
+        public decimal Power
+        {
+            get { return Size; }
+            set { Size = value; }
+        }
+
+        /// <summary>Anteil des Eigenverbrauchs und Einspeiseart aus dem Import</summary>
+        public decimal SelfConsumption { get; set; }
+        public decimal FeedInMoney { get; set; }
+        public bool FullFeedIn { get; set; } = true;
+        public bool SurplusFeedIn { get; set; } = true;
+
+        #endregion
     }
 }

@@ -5,7 +5,11 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public partial class InvestmentCosts
     {
-        public InvestmentCostType InvestmentCostType { get { return Type; } }
+        public InvestmentCostType InvestmentCostType
+        {
+            get { return Type; }
+            set { Type = value; }
+        }
         public InvestmentCostType InvestmentCostsType { get { return Type; } }
 
         public decimal TotalCost { get { return Total; } }
@@ -28,5 +32,19 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         public decimal Mehrkosten { get { return Misc; } }
         /// <summary>Zuschüsse, die abgezogen werden</summary>
         public decimal Gutachten { get { return Subsidy; } }
+
+        // Import: Module, Wechselrichter, Montage, Installationskosten, Verlegung, Sonstiges, Gesamt.
+        public decimal ModulePrice { get { return Generator; } set { Generator = value; } }
+        public decimal InverterPrice { get { return Inverter; } set { Inverter = value; } }
+        public decimal UnmountPrice { get { return Installation; } set { Installation = value; } }
+        public decimal ProcessPrice { get { return Counter; } set { Counter = value; } }
+        public decimal LayingPrice { get { return Connection; } set { Connection = value; } }
+        public decimal OtherPrice { get { return Misc; } set { Misc = value; } }
+        public decimal TotalPrice { get { return Total; } set { Total = value; } }
+
+        /// <summary>Wechselrichtertausch: Aufschlag in Prozent, Abstand in Jahren, Preis</summary>
+        public decimal InvertersPercentage { get; set; }
+        public int InvertersYear { get; set; }
+        public decimal InvertersCosts { get; set; }
     }
 }

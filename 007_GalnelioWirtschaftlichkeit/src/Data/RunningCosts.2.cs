@@ -9,7 +9,11 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// </summary>
     public partial class RunningCosts
     {
-        public RunningCostsType RunningCostsType { get { return Type; } }
+        public RunningCostsType RunningCostsType
+        {
+            get { return Type; }
+            set { Type = value; }
+        }
 
         /// <summary>Betriebskosten in Prozent der Investitionskosten</summary>
         public decimal ProcRunningCosts { get { return Percentage; } }
@@ -52,5 +56,19 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         /// </summary>
         public decimal ZeitwertWechselrichter { get { return 0; } }
         public decimal ZeitwertBatterie { get { return 0; } }
+
+        // Import: Versicherung, Teilwartung, Gesamtwartung, Vsicherung (Zähler), Stundenpreis
+        // (Verwaltung), zusätzliche Kosten und Flächen (Pacht), Preissteigerung.
+        public decimal Covering { get { return Insurance; } set { Insurance = value; } }
+        public decimal PartCoveringCost { get { return Repair; } set { Repair = value; } }
+        public decimal TotalCoveringCost { get { return Service; } set { Service = value; } }
+        public decimal CoveringCost { get { return Counter; } set { Counter = value; } }
+        public decimal MarketValue { get { return Administration; } set { Administration = value; } }
+        public decimal AdditionalCosts { get { return Misc; } set { Misc = value; } }
+        public decimal AdditionalSurfaces { get { return Rent; } set { Rent = value; } }
+        public decimal PriceIncrease { get { return AnnualIncrease; } set { AnnualIncrease = value; } }
+
+        /// <summary>Inflationsrate aus dem Import</summary>
+        public decimal Inflation { get; set; }
     }
 }
