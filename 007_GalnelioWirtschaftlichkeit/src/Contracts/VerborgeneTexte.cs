@@ -4,7 +4,7 @@ namespace Galnelio.Practices.Helper
     /// Stands for the lookup of the code's hidden strings. It decodes nothing: the number is
     /// returned as text.
     /// </summary>
-    public static class StringTable
+    internal static class StringTable
     {
         public static string GetString(int p_Nummer)
         {
@@ -19,7 +19,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// Stands for the lookup of the code's hidden strings. It decodes nothing: the number is
     /// returned as text.
     /// </summary>
-    public static class Resources
+    internal static class Resources
     {
         public static string GetString(int p_Nummer)
         {
@@ -34,7 +34,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     /// Stands for the lookup of the code's hidden strings. It decodes nothing: the number is
     /// returned as text.
     /// </summary>
-    public class GalnelioMessages
+    internal class GalnelioMessages
     {
         public static readonly GalnelioMessages Default = new GalnelioMessages();
 

@@ -4,7 +4,7 @@ using Galnelio.Wirtschaftlichkeit.models;
 
 namespace Galnelio.Contracts.adapter
 {
-    public static class WerteAusXmlReaderLesen
+    internal static class WerteAusXmlReaderLesen
     {
         /// <summary>
         /// Übernimmt das Attribut, auf dem der Reader steht, als Text der Sprache mit dem

@@ -4,7 +4,7 @@ using System.IO;
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
     /// <summary>Protokoll der Fehler der Berechnung</summary>
-    public static class Log
+    internal static class Log
     {
         /// <summary>Hängt die Meldung mit Zeitstempel an die Protokolldatei im Temp-Verzeichnis an.</summary>
         public static void WriteToFile(string p_Meldung)

@@ -108,14 +108,14 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     }
 
     /// <summary>Schlüssel der Texte der Demoversion</summary>
-    public enum LangKey
+    internal enum LangKey
     {
         DemoFilePath,
         DemoDescription
     }
 
     /// <summary>Texte der Demoversion in der eingestellten Sprache</summary>
-    public class LanguageHelper
+    internal class LanguageHelper
     {
         public static readonly LanguageHelper Instance = new LanguageHelper();
 

@@ -3,7 +3,7 @@ using System;
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
     /// <summary>Umwandlung in decimal</summary>
-    public static class Conv
+    internal static class Conv
     {
         public static decimal ToDec(object p_Wert)
         {
@@ -12,7 +12,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     }
 
     /// <summary>Rechnen mit Geldbeträgen</summary>
-    public static class UIComV2
+    internal static class UIComV2
     {
         /// <summary>Differenz zweier Beträge</summary>
         public static decimal SubDc(decimal p_A, decimal p_B)

@@ -1,7 +1,7 @@
 namespace Galnelio.Wirtschaftlichkeit.Data
 {
     /// <summary>Elementnamen der Betriebskosten im Projektformat</summary>
-    public static class XmlDefDAO
+    internal static class XmlDefDAO
     {
         public const string SCHEMA_ADMINISTRATION = "ADMINISTRATION";
         public const string SCHEMA_ANNUALINCREASE = "ANNUALINCREASE";
@@ -21,7 +21,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     }
 
     /// <summary>Elementnamen der Steuerdaten im Projektformat</summary>
-    public static class Constants
+    internal static class Constants
     {
         public const string tag_businessTax = "businessTax";
         public const string tag_businessTax2 = "businessTax2";
@@ -42,7 +42,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     }
 
     /// <summary>Elementnamen der Vergütungssätze eines Jahres</summary>
-    public static class Tokens
+    internal static class Tokens
     {
         public const string Payment1000Until10000_April2012 = "Payment1000Until10000_April2012";
         public const string Payment10Until1000_April2012 = "Payment10Until1000_April2012";
@@ -60,7 +60,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
     }
 
     /// <summary>Elementnamen der Finanzierung und Textschlüssel</summary>
-    public static class Strings
+    internal static class Strings
     {
         public const string FinancingCreditInterestDetailXML = "FinancingCreditInterestDetail";
         public const string FinancingCreditInterestXML = "FinancingCreditInterest";

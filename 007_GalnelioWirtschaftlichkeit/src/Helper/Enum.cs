@@ -3,7 +3,7 @@ using System;
 namespace Galnelio.Helper
 {
     /// <summary>Hilfen für Aufzählungen</summary>
-    public static class Enum
+    internal static class Enum
     {
         /// <summary>
         /// Der Wert der Aufzählung mit dem Namen (ohne Beachtung der Groß-/Kleinschreibung);

@@ -3,7 +3,7 @@ using System.Xml;
 namespace Galnelio.Helper
 {
     /// <summary>Umwandlung von XML-Texten mit Ersatzwert</summary>
-    public static class XMLErweiterung
+    internal static class XMLErweiterung
     {
         public static int XMLStringToInt32(this string p_Text, int p_Ersatzwert)
         {
