@@ -64,6 +64,9 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(795.05M, decimal.Round(project.CreditAmortisation(0, 1), 2));
             Assert.Equal(460.25M, decimal.Round(project.CreditInterest(0, 2), 2));
             Assert.Equal(9204.95M, decimal.Round(project.CreditResidualDebt(0, 2), 2));
+            // The result plan books the same interest in the same years.
+            Assert.Equal(500M, decimal.Round(project.CreditInterest_ResultPlan(0, 1), 2));
+            Assert.Equal(460.25M, decimal.Round(project.CreditInterest_ResultPlan(0, 2), 2));
 
             // Cash flow: year 0 pays 15,000 EUR investment and 19 % VAT (2850 EUR) and receives
             // the 10,000 EUR loan: -7850; year 1 gets the VAT back: 1465 - 1295.05 + 2850 =

@@ -126,9 +126,10 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 return (0.0M);
 
             // With variable interest, NominalInterest is added to the variant's interest after
-            // PeriodLock; both are percentages and are divided by 100.
+            // PeriodLock, which counts months (so / 12 gives years); both are percentages and are
+            // divided by 100.
             if ((credit.Conditions.VariableInterest) &&
-                (yearCredit > credit.Variant.PeriodLock))
+                (yearCredit > credit.Variant.PeriodLock / 12))
                 return ((credit.Variant.Interest + credit.Conditions.NominalInterest) / 100);
 
             else

@@ -311,9 +311,9 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             }
 
             int n = this.PeriodCount(credit, year);
-            // This plan reads the residual debt one slot earlier, at index i - 1. For that reason
-            // i must be at least 1.
-            int i = this.PeriodStart(credit, year);
+            // This plan counts periods from 1, like CreditAmortisation, and reads the residual debt
+            // one slot earlier, at index i - 1. For that reason i must be at least 1.
+            int i = this.PeriodStart(credit, year) + 1;
             int v = (year - credit.Start - 1);
             for (int e = 0; e < n; e++)
             {
