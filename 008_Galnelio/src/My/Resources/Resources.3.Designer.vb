@@ -3,9 +3,7 @@ Namespace My.Resources
     '''<summary>
     '''  Eine stark typisierte Ressourcenklasse zum Suchen von lokalisierten Zeichenfolgen usw.
     '''</summary>
-    Friend Module Resources
-        
-        Private resourceCulture As Global.System.Globalization.CultureInfo
+    Partial Friend Module Resources
         
         '''<summary>
         '''  Sucht eine lokalisierte Zeichenfolge.
