@@ -69,6 +69,17 @@ Namespace Galnelio
 
         End Class
 
+        ''' <summary>
+        ''' Schreibt Objekte mit Galnelio.Helper.XML.Serialisation(Of T) in eine Datei.
+        ''' </summary>
+        Public Class XmlSerializer
+
+            Public Shared Function SerializeToFile(Of T)(ByVal p_Dateiname As String, ByVal p_Objekt As T, ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType, ByVal p_boOverwrite As Boolean) As Boolean
+                Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(p_Dateiname, p_Objekt, p_Typ, p_boOverwrite)
+            End Function
+
+        End Class
+
     End Class
 
 End Namespace

@@ -1,0 +1,82 @@
+Imports Xunit
+
+Public Class SerialisationTest
+
+    Private Shared Function neuerOrdner() As String
+        Dim l_Ordner As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "h10_" & Guid.NewGuid().ToString("N")) & System.IO.Path.DirectorySeparatorChar
+        System.IO.Directory.CreateDirectory(l_Ordner)
+        Return l_Ordner
+    End Function
+
+    Private Shared Function preisliste() As List(Of Galnelio.DbPreise)
+        Return New List(Of Galnelio.DbPreise) From {
+            New Galnelio.DbPreise With {.Artikelnummer = "100200", .Preis = 12.5D},
+            New Galnelio.DbPreise With {.Artikelnummer = "100201", .Preis = 3D}}
+    End Function
+
+    ''' <summary>Jede Form schreibt die Preisliste in den Datenbankordner und liest sie wieder.</summary>
+    <Theory>
+    <InlineData(Galnelio.Helper.XML.enumSerialisationType.XML)>
+    <InlineData(Galnelio.Helper.XML.enumSerialisationType.Binaer)>
+    <InlineData(Galnelio.Helper.XML.enumSerialisationType.Komprimiert)>
+    <InlineData(Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt)>
+    Public Sub JedeFormSchreibtUndLiestEineListe(ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType)
+        Dim l_Ordner As String = neuerOrdner()
+        Assert.True(Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startSerialize(l_Ordner, preisliste(), p_Typ, False))
+        Assert.True(System.IO.File.Exists(l_Ordner & "Datenbank_DbPreise.dat"))
+
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, p_Typ, False)
+
+        Assert.Equal(2, l_Gelesen.Count)
+        Assert.Equal("100200", l_Gelesen(0).Artikelnummer)
+        Assert.Equal(12.5D, l_Gelesen(0).Preis)
+        Assert.Equal("100201", l_Gelesen(1).Artikelnummer)
+        Assert.Equal(3D, l_Gelesen(1).Preis)
+    End Sub
+
+    ''' <summary>
+    ''' Die Datenbanken werden in einer Form geschrieben und mit dem Namen einer anderen gelesen
+    ''' (die DCOptimizer-Datenbank komprimiert geschrieben, binär gelesen; die Preise im XML
+    ''' geschrieben, verschlüsselt gelesen): gelesen wird die Form der Datei.
+    ''' </summary>
+    <Fact>
+    Public Sub GelesenWirdDieFormDerDatei()
+        Dim l_Ordner As String = neuerOrdner()
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Galnelio.Serialisation.XmlSerializer.SerializeToFile(l_Ordner & "Datenbank_DbPreise.dat", preisliste(), Galnelio.Helper.XML.enumSerialisationType.Komprimiert, False)
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.binaer, False)
+        Assert.Equal(2, l_Gelesen.Count)
+
+        l_Gelesen = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startSerialize(l_Ordner, preisliste(), Galnelio.Helper.XML.enumSerialisationType.XML, False)
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Assert.Equal("100201", l_Gelesen(1).Artikelnummer)
+    End Sub
+
+    ''' <summary>Fehlt die Datei, bleibt die Liste Nothing (die Aufrufer legen dann eine neue an).</summary>
+    <Fact>
+    Public Sub FehlendeDateiLaesstDasObjektUnveraendert()
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(neuerOrdner(), l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.XML, False)
+        Assert.Null(l_Gelesen)
+    End Sub
+
+    ''' <summary>Eine beschädigte Datei wird mit der Meldung des Serialisierers abgewiesen.</summary>
+    <Fact>
+    Public Sub BeschaedigteDateiWirdAbgewiesen()
+        Dim l_Ordner As String = neuerOrdner()
+        Dim l_Datei As String = l_Ordner & "Datenbank_DbPreise.dat"
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startSerialize(l_Ordner, preisliste(), Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        ' ein Zeichen des verschlüsselten Textes ändern: der letzte Block entschlüsselt nicht mehr
+        Dim l_Text As String = System.IO.File.ReadAllText(l_Datei)
+        System.IO.File.WriteAllText(l_Datei, "QUFB" & l_Text.Substring(4))
+
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Dim ex As System.IO.InvalidDataException = Assert.Throws(Of System.IO.InvalidDataException)(
+            Sub() Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False))
+        Assert.Equal("Die Datei '" & l_Datei & "' ist defekt und kann nicht gelesen werden.", ex.Message)
+        Assert.Null(l_Gelesen)
+    End Sub
+
+End Class
