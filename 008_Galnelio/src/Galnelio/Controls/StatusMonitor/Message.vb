@@ -932,6 +932,33 @@ Partial Public Class Message
         m_TextUnit = String.Empty
     End Sub
 
+    ''' <summary>
+    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit und Link.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String)
+        Me.New()
+        m_TextKey = p_TextKey
+        m_Multilingual = p_Multilingual
+        m_Link = p_Link
+    End Sub
+
+    ''' <summary>
+    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit, Link und Kanal.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String, ByVal p_Channel As String)
+        Me.New(p_TextKey, p_Multilingual, p_Link)
+        m_Channel = p_Channel
+    End Sub
+
+    ''' <summary>
+    ''' Nachricht mit Textschlüssel, Wert, Einheit, Sprachabhängigkeit und Link.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_TextValue As String, ByVal p_TextUnit As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String)
+        Me.New(p_TextKey, p_Multilingual, p_Link)
+        m_TextValue = p_TextValue
+        m_TextUnit = p_TextUnit
+    End Sub
+
     'Copy Method
     ''' <summary>
     ''' Erzeugt eine Kopie von Message
