@@ -6,7 +6,7 @@ Namespace Galnelio
 ''' Basisklasse für alle UserControls in PVScout, die zu den Galnelio-MultiLanguageControls gehören.
 ''' </summary>
 Partial Public Class UserControl
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Events hinblenden"
 

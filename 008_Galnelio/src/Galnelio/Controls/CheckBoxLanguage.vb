@@ -1,7 +1,7 @@
 Namespace Galnelio.Controls
 Public Class CheckBoxLanguage
     Inherits CheckBox
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
 
 #Region "Sprachwechsel"
@@ -52,7 +52,7 @@ Public Class CheckBoxLanguage
 
 
 #Region "Sprachsteuerung"
-    Public Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey
+    Public Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get

@@ -16,7 +16,7 @@ Public Class ColumnHeader
     ''' Schlüssel für die Übersetzung
     ''' </summary>
     Dim m_textKey As String
-    Public Property TextKey() As String
+    Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get

@@ -4,7 +4,7 @@ Namespace Galnelio.Controls
 ''' </summary>
 <System.ComponentModel.DefaultEvent("SelectedIndexChanged")> Public Class ComboBoxLanguageSelfTranslatedClass
     Inherits System.Windows.Forms.ComboBox
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
     ''' <summary>
     ''' Gibt den Wert des ausgewählten Items 
@@ -61,7 +61,7 @@ Namespace Galnelio.Controls
     ''' The control has no text key of its own; the getter always returns empty and the setter
     ''' discards the value.
     ''' </summary>
-    Private Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey
+    Private Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return String.Empty
         End Get

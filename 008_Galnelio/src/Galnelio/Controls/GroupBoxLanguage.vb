@@ -11,7 +11,7 @@ Namespace Galnelio.Controls
 ''' </summary>
 <System.ComponentModel.DefaultEvent("HeaderDoubleClicked")> _
 Public Class GroupBoxLanguage
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 #Region "Declarations"
     Private m_TextKey As String
     Public Event TextKeyChanged(p_sender As Object, p_TextKey As String)

@@ -16,7 +16,7 @@ Public Class LabelLanguage
         End If
     End Sub
 
-    Public Property TextKey() As String
+    Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return Me.m_textKey
         End Get

@@ -23,7 +23,7 @@ Public Class LabelNumLanguage
     ''' Schlüssel für die Übersetzung
     ''' </summary>
     Dim m_key As String
-    Public Property TextKey() As String
+    Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_key
         End Get

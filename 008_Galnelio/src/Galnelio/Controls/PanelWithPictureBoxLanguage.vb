@@ -4,7 +4,7 @@ Namespace Galnelio.Controls
     <System.ComponentModel.DefaultEvent("Click")> _
       Public Class PanelWithPictureBoxLanguage
         Inherits System.Windows.Forms.PictureBox
-        Implements Galnelio.Language.IControlMultiLanguage
+        Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Language"
         'Sprachdatei setzen
@@ -24,7 +24,7 @@ Namespace Galnelio.Controls
         Private Sub setLanguageSpracheInterface() Implements Galnelio.Sprache.IControlMultiLanguage.setLanguage 'nicht Public, weil es sonst im Quellcode eingeblendet wird
             Me.setLanguage()
         End Sub
-        Public Property TextKey() As String  'wichtig fuer Funktion: PVscout.Sprache.setLanguage(Control)
+        Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey  'wichtig fuer Funktion: PVscout.Sprache.setLanguage(Control)
             Get
                 ' This is always empty and assignments are ignored; the translated text comes only
                 ' from ToolTipTextNummer.

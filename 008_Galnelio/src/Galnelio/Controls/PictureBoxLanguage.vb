@@ -1,6 +1,6 @@
 Namespace Galnelio.Controls
 Partial Public Class PictureBoxLanguage
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
     Private m_ToolTipTextNummer As String
 
@@ -12,7 +12,7 @@ Partial Public Class PictureBoxLanguage
         Me.setToolTip(PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
     End Sub
 
-    Public Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControl.TextKey
+    Public Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             ' The tooltip key is kept separately. This key always reads as empty, and assignments
             ' are dropped.

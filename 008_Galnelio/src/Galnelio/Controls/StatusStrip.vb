@@ -21,7 +21,7 @@ Friend Class StatusStrip
     End Sub
 
     Dim m_textKey As String
-    Public Property TextKey As String
+    Public Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get

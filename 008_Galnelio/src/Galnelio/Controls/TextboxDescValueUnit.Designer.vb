@@ -3,12 +3,12 @@ Namespace Galnelio.Controls
 Partial Class TextboxDescValueUnit
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents labDesc As Galnelio.LabelLanguage
+    Friend WithEvents labDesc As Galnelio.Controls.LabelLanguage
     Friend WithEvents txtValue As TextBox
     Friend WithEvents labUnit As Label
 
     Private Sub InitializeComponent()
-		Me.labDesc = New Galnelio.LabelLanguage()
+		Me.labDesc = New Galnelio.Controls.LabelLanguage()
 		Me.txtValue = New TextBox()
 		Me.labUnit = New Label()
 		Me.SuspendLayout()

@@ -212,7 +212,7 @@ Public Class TextboxDescValueUnitConverterLanguage
         End Set
     End Property
     Private m_Unit As UnitConverterCollection.UnitConverterEnum
-    Private m_UnitConverter As Galnelio.Typ.UnitConverter.UnitConverter
+    Private m_UnitConverter As Galnelio.Controls.UnitConverter
 
 #Region "funktionen fuer Unitconverter"
     ''' <summary>

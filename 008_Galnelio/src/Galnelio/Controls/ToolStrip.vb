@@ -31,7 +31,7 @@ Namespace Galnelio.Controls
 
 
 		'is just used to be able to load components from the toolstrip
-		Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey 'for correct language assignment
+		Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey 'for correct language assignment
 			Get
 				' The strip has no caption key of its own; the getter always returns empty and the
 				' setter discards the value.

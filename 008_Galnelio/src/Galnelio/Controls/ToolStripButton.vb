@@ -17,7 +17,7 @@ Namespace Galnelio.Controls
 			MyBase.Text = MyBase.ToString()
 		End Sub
 
-		Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey
+		Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
 			Get
 				Return m_TextKey
 			End Get

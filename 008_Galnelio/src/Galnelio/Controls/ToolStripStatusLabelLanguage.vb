@@ -23,7 +23,7 @@ Public Class ToolStripStatusLabelLanguage
     End Property
 
     Dim m_textKey As String
-    Public Property TextKey As String
+    Public Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get

@@ -30,7 +30,7 @@ Public Class ToolStripStatusLabelMaskedLanguage
         doMask()
     End Sub
 
-    Public Property TextKey As String
+    Public Property TextKey As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return String.Empty
         End Get

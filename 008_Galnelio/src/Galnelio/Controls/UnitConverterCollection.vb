@@ -13,7 +13,7 @@ Namespace Galnelio.Controls
         ''' <summary>
         ''' Unbekannt and any unlisted value return Nothing, so callers must check the result.
         ''' </summary>
-        Public Shared Function convertTo(ByVal p_UnitConverterEnum As UnitConverterEnum) As Galnelio.Typ.UnitConverter.UnitConverter
+        Public Shared Function convertTo(ByVal p_UnitConverterEnum As UnitConverterEnum) As Galnelio.Controls.UnitConverter
             Select Case p_UnitConverterEnum
                 Case UnitConverterEnum.Gewichte
                     Return Gewichte
@@ -30,15 +30,15 @@ Namespace Galnelio.Controls
         ''' Each access builds a new converter, so a DisplayUnit set on one result is not seen by
         ''' the next.
         ''' </summary>
-        Public Shared ReadOnly Property Gewichte() As Galnelio.Typ.UnitConverter.UnitConverter
+        Public Shared ReadOnly Property Gewichte() As Galnelio.Controls.UnitConverter
             Get
-                Return New Galnelio.Typ.UnitConverter.Gewichte()
+                Return New Galnelio.Controls.UnitConverterGewichte()
             End Get
         End Property
 
-        Public Shared ReadOnly Property Laengeneinheiten() As Galnelio.Typ.UnitConverter.UnitConverter
+        Public Shared ReadOnly Property Laengeneinheiten() As Galnelio.Controls.UnitConverter
             Get
-                Return New Galnelio.Typ.UnitConverter.Laengeneinheiten()
+                Return New Galnelio.Controls.UnitConverterLaengeneinheiten()
             End Get
         End Property
 #End Region

@@ -22,9 +22,9 @@ Public Class UnitConverterContextMenuStrip
     ''' </summary>
     Protected Shared s_ContextMenuType As ContextMenuTypeOfUnitConverter = ContextMenuTypeOfUnitConverter.NoContextMenu
 
-    Private m_UnitConverter As Galnelio.Typ.UnitConverter.UnitConverter
+    Private m_UnitConverter As Galnelio.Controls.UnitConverter
 
-    Public Sub New(ByVal p_control As Object, ByVal p_UnitConverter As Galnelio.Typ.UnitConverter.UnitConverter)
+    Public Sub New(ByVal p_control As Object, ByVal p_UnitConverter As Galnelio.Controls.UnitConverter)
         MyBase.New()
         m_UnitConverter = p_UnitConverter
 

@@ -19,16 +19,16 @@ Partial Class UserStandortAuswahl
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Private Sub InitializeComponent()
-        Me.comboOrt = New Galnelio.ComboBoxLanguage()
-        Me.comboLand = New Galnelio.ComboBoxLanguage()
-        Me.comboRegion = New Galnelio.ComboBoxLanguage()
-        Me.labLand = New Galnelio.LabelLanguage()
-        Me.labRegion = New Galnelio.LabelLanguage()
-        Me.labOrt = New Galnelio.LabelLanguage()
-        Me.labKontinent = New Galnelio.LabelLanguage()
-        Me.comboKontinent = New Galnelio.ComboBoxLanguage()
-        Me.labLieferant = New Galnelio.LabelLanguage()
-        Me.comboLieferant = New Galnelio.ComboBoxLanguage()
+        Me.comboOrt = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboLand = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboRegion = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labLand = New Galnelio.Controls.LabelLanguage()
+        Me.labRegion = New Galnelio.Controls.LabelLanguage()
+        Me.labOrt = New Galnelio.Controls.LabelLanguage()
+        Me.labKontinent = New Galnelio.Controls.LabelLanguage()
+        Me.comboKontinent = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labLieferant = New Galnelio.Controls.LabelLanguage()
+        Me.comboLieferant = New Galnelio.Controls.ComboBoxLanguage()
         Me.SuspendLayout()
         '
         'comboOrt
@@ -157,16 +157,16 @@ Partial Class UserStandortAuswahl
         Me.Size = New System.Drawing.Size(340, 156)
         Me.ResumeLayout(False)
     End Sub
-    Friend WithEvents comboOrt As Galnelio.ComboBoxLanguage
-    Friend WithEvents comboLand As Galnelio.ComboBoxLanguage
-    Friend WithEvents comboRegion As Galnelio.ComboBoxLanguage
-    Friend WithEvents labLand As Galnelio.LabelLanguage
-    Friend WithEvents labRegion As Galnelio.LabelLanguage
-    Friend WithEvents labOrt As Galnelio.LabelLanguage
-    Friend WithEvents labKontinent As Galnelio.LabelLanguage
-    Friend WithEvents comboKontinent As Galnelio.ComboBoxLanguage
-    Friend WithEvents labLieferant As Galnelio.LabelLanguage
-    Friend WithEvents comboLieferant As Galnelio.ComboBoxLanguage
+    Friend WithEvents comboOrt As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboLand As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboRegion As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labLand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labRegion As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labOrt As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labKontinent As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboKontinent As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labLieferant As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboLieferant As Galnelio.Controls.ComboBoxLanguage
 
 End Class
 End Namespace

@@ -23,7 +23,7 @@ Namespace Galnelio.Controls.Diagramm
 
     Partial Public Class Diagramm
         Inherits System.Windows.Forms.UserControl
-        Implements Galnelio.Language.IControlMultiLanguage
+        Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
 #Region "Fields"
 
@@ -100,7 +100,7 @@ Namespace Galnelio.Controls.Diagramm
             If MultiLanguage Then Me.Invalidate()
         End Sub
 
-        Public Property TextKey As String Implements Language.IControlMultiLanguage.TextKey
+        Public Property TextKey As String Implements Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
 
 #End Region
 

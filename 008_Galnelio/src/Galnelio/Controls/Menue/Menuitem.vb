@@ -5,7 +5,7 @@ Namespace Galnelio.Controls.Menue
 
     Partial Public Class MenuItem
         Inherits System.Windows.Forms.MenuItem
-        Implements Galnelio.Language.IControlMultiLanguage
+        Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
         Private m_textKey As String
 
@@ -17,7 +17,7 @@ Namespace Galnelio.Controls.Menue
             MyBase.Text = Global.PVscout.Sprache.Sprache.getText(TextKey)
         End Sub
 
-        Public Property TextKey() As String
+        Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
             Get
                 Return Me.m_textKey
             End Get

@@ -5,7 +5,7 @@ Namespace Galnelio.Controls.Menue
 <System.ComponentModel.DefaultEvent("Click")> _
 Public Class ToolStripMenuItemLanguage
     Inherits System.Windows.Forms.ToolStripMenuItem
-    Implements IControlMultiLanguage
+    Implements IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
 
     Public Sub New()
         MyBase.new()
@@ -42,7 +42,7 @@ Public Class ToolStripMenuItemLanguage
     End Sub
 
     Private m_textKey As String
-    Public Property TextKey() As String
+    Public Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get

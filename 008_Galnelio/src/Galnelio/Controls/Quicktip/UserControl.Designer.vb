@@ -23,7 +23,7 @@ Partial Class UserControl
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.labTitle = New Galnelio.LabelLanguage()
+        Me.labTitle = New Galnelio.Controls.LabelLanguage()
         Me.pic = New System.Windows.Forms.PictureBox()
         CType(Me.pic, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -61,7 +61,7 @@ Partial Class UserControl
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents labTitle As Galnelio.LabelLanguage
+    Friend WithEvents labTitle As Galnelio.Controls.LabelLanguage
     Friend WithEvents pic As System.Windows.Forms.PictureBox
 
 End Class

@@ -1,7 +1,7 @@
 Namespace Galnelio.Controls.RadioButton
 Public Class RadioButtonLanguage
     Inherits RadioButton
-    Implements Galnelio.Language.IControlMultiLanguage
+    Implements Galnelio.Language.IControlMultiLanguage, Galnelio.Sprache.IControlMultiLanguage
     Implements IReloadable
 
 
@@ -11,7 +11,7 @@ Public Class RadioButtonLanguage
         Me.Text = PVscout.Sprache.Sprache.getText(Me.TextKey)
     End Sub
 
-    Public Shadows Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControl.TextKey
+    Public Shadows Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
         Get
             Return m_textKey
         End Get
@@ -25,15 +25,15 @@ Public Class RadioButtonLanguage
 
 #Region "IReloadable"
 
-    Public Sub ReloadMe() Implements Galnelio.IReloadable.ReloadMe
+    Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
     End Sub
 
-    Public Sub ResetMe() Implements Galnelio.IReloadable.ResetMe
+    Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
         ' Only the checked state is cleared; the key and caption stay.
         MyBase.Checked = False
     End Sub
 
-    Public Sub SaveMe() Implements Galnelio.IReloadable.SaveMe
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
     End Sub
 
 #End Region

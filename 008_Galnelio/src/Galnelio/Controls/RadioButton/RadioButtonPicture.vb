@@ -3,7 +3,7 @@ Imports Galnelio.Interface
 Namespace Galnelio.Controls.RadioButton
 <DefaultEvent("CheckedChanged")> Public Class RadioButtonPicture
     Inherits PictureBoxLanguage
-    Implements Galnelio.Interface.My.Settings.IReloadable
+    Implements Galnelio.Controls.IReloadable
 
     Public Delegate Sub CheckedChangedEventHandler(ByVal sender As Object, ByVal e As EventArgs)
     Public Event CheckedChanged As CheckedChangedEventHandler
@@ -28,15 +28,15 @@ Namespace Galnelio.Controls.RadioButton
     Dim m_sizeXAndYDivMousEnter As Integer
 
 #Region "Implementierung Interface IReloadable"
-    Public Sub ReloadMe() Implements Galnelio.Interface.My.Settings.IReloadable.ReloadMe
+    Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
     End Sub
 
-    Public Sub ResetMe() Implements Galnelio.Interface.My.Settings.IReloadable.ResetMe
+    Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
         ' Goes through the Checked setter, so CheckedChanged is raised.
         Me.Checked = False
     End Sub
 
-    Public Sub SaveMe() Implements Galnelio.Interface.My.Settings.IReloadable.SaveMe
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
     End Sub
 #End Region
 

@@ -22,7 +22,7 @@ Partial Class UserControl
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.labStatusMonitorTitle = New Galnelio.LabelLanguage()
+        Me.labStatusMonitorTitle = New Galnelio.Controls.LabelLanguage()
         Me.panSpacer = New Galnelio.Panel()
         Me.SuspendLayout()
         '
@@ -62,7 +62,7 @@ Partial Class UserControl
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents labStatusMonitorTitle As Galnelio.LabelLanguage
+    Friend WithEvents labStatusMonitorTitle As Galnelio.Controls.LabelLanguage
     Friend WithEvents panSpacer As Galnelio.Panel
 End Class
 End Namespace
