@@ -25,6 +25,13 @@ Namespace Galnelio.Helper
             Return System.Enum.GetValues(p_enumType).GetValue(0)
         End Function
 
+        ''' <summary>
+        ''' Die Namen aller Werte der Aufzählung, z. B. für eine Auswahlliste.
+        ''' </summary>
+        Public Function getEnumNames(ByVal p_enumType As Type) As String()
+            Return System.Enum.GetNames(p_enumType)
+        End Function
+
     End Module
 
 End Namespace

@@ -7,22 +7,22 @@ Namespace Style.Pen
 ''' </summary>
 Public Class Druck
     Public Shared Function getBlack05Solid() As System.Drawing.Pen
-        Return New System.Drawing.Pen(Color.Black, 0.5)
+        Return New System.Drawing.Pen(System.Drawing.Color.Black, 0.5)
     End Function
     Public Shared Function getBlack01Solid() As System.Drawing.Pen
-        Return New System.Drawing.Pen(Color.Black, 0.1)
+        Return New System.Drawing.Pen(System.Drawing.Color.Black, 0.1)
     End Function
     Public Shared Function getBlack025Solid() As System.Drawing.Pen
-        Return New System.Drawing.Pen(Color.Black, 0.25)
+        Return New System.Drawing.Pen(System.Drawing.Color.Black, 0.25)
     End Function
     Public Shared Function getBlack025Dotedt() As System.Drawing.Pen
-        Dim p As New System.Drawing.Pen(Color.Black, 0.25)
+        Dim p As New System.Drawing.Pen(System.Drawing.Color.Black, 0.25)
         p.DashStyle = Drawing2D.DashStyle.Dot
 
         Return p
     End Function
     Public Shared Function getBlack01Dash() As System.Drawing.Pen
-        Dim p As New System.Drawing.Pen(Color.Black, 0.1)
+        Dim p As New System.Drawing.Pen(System.Drawing.Color.Black, 0.1)
         p.DashStyle = Drawing2D.DashStyle.Dash
 
         Return p
