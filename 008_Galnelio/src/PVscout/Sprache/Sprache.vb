@@ -33,6 +33,10 @@ Namespace PVscout.Sprache
             Return Galnelio.Sprache.Sprache.getText(p_TextKey)
         End Function
 
+        Public Shared Function getText(ByVal p_TextNr As Integer) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+        End Function
+
         ''' <summary>
         ''' Steht für die Suche der verborgenen Texte; es wird nichts entschlüsselt, die Nummer wird
         ''' als Text zurückgegeben.
