@@ -224,14 +224,14 @@ Partial Public Class FrmMain : Inherits Form
                 Dim index As Integer = 0
                 For Each vorhandeneOfferte In vorhandeneOffertenObjekt.List
 
-                    If vorhandeneOfferte.Benutzer = My.User.Name Then
+                    If vorhandeneOfferte.User = My.User.Name Then
 
-                        If File.Exists(vorhandeneOfferte.Pfad) Then
+                        If File.Exists(vorhandeneOfferte.Name) Then
                             parentMenuItemfertig = True
 
                             menueElement = New ToolStripMenuItemProjektverlauf
 
-                            pfad = vorhandeneOfferte.Pfad
+                            pfad = vorhandeneOfferte.Name
 
                             ' Keeps the last 37 characters behind "...", so the text is at most 40
                             ' characters. For example, a 55-character path shows as "..." plus its
@@ -242,8 +242,8 @@ Partial Public Class FrmMain : Inherits Form
 
                             menueElement.Text = pfad
                             ' Tag holds the full path, because Text may be shortened.
-                            menueElement.Tag = vorhandeneOfferte.Pfad
-                            menueElement.ToolTipText = vorhandeneOfferte.Pfad & ")" & vorhandeneOfferte.Datum.ToString()
+                            menueElement.Tag = vorhandeneOfferte.Name
+                            menueElement.ToolTipText = vorhandeneOfferte.Name & ")" & vorhandeneOfferte.From.ToString()
 
                             AddHandler menueElement.Click, AddressOf mIProjektVerlaufDateiProjektOpem_Click
                             menueOpenFiles.DropDownItems.Add(menueElement)

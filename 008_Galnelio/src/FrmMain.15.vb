@@ -49,7 +49,7 @@ Partial Public Class FrmMain
         ' pv is filled by reference. It stays Nothing when no stored history is read, and the
         ' branch below then starts a new list holding only this project.
         Serialisation(Of ProjektverlaufListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
-        neuePvEntry = New Projektverlauf(p_fileName, getProjektnummerValue(getProjektnummer().ToString), getProjektname())
+        neuePvEntry = New Projektverlauf(p_fileName, Now, My.User.Name)
         If pv Is Nothing Then
             pv = New ProjektverlaufListe
             pv.List.Add(neuePvEntry)

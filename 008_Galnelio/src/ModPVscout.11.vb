@@ -69,7 +69,7 @@ Partial Public Module ModPVscout
 
         saveFileDialog1.FileName = datei.Name
         saveFileDialog1.InitialDirectory = verzeichnis
-        saveFileDialog1.Filter = getDateiFilter()
+        saveFileDialog1.Filter = ApplicationFileInfo.FileFilter
 
         ' Cancelling leaves the project and its file name untouched.
         If saveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
@@ -101,9 +101,9 @@ Partial Public Module ModPVscout
 
             ' The project only takes the new path after the write succeeded. After a failed write
             ' it keeps its previous file name.
-            g_projekt.setSpeicherort(saveFileDialog1.FileName)
-            g_dlgMain.setzeTitel(g_projekt.PVScoutProjektDateiName)
-            g_dlgMain.fuegeLetzteDateiHinzu(g_projekt.PVScoutProjektDateiName)
+            g_projekt.ProjektdateiNameMitPfad = saveFileDialog1.FileName
+            g_dlgMain.setzeTitel(g_projekt.ProjektdateiNameMitPfad)
+            g_dlgMain.reloadProjekverlauf(g_projekt.ProjektdateiNameMitPfad)
             g_dlgMain.Activate()
 
             Return True
@@ -135,7 +135,7 @@ Partial Public Module ModPVscout
 
         ' A project that has never been saved has no file name, so the "save as" dialog is shown
         ' instead.
-        If String.IsNullOrEmpty(g_projekt.PVScoutProjektDateiName) Then
+        If String.IsNullOrEmpty(g_projekt.ProjektdateiNameMitPfad) Then
             Return SaveProjectAs(func)
         End If
 
@@ -159,7 +159,7 @@ Partial Public Module ModPVscout
             ' updated in memory and True is returned.
             If p_Save Then
                 'projekt selbst speichern
-                Serialisierer.Speichere(g_projekt.PVScoutProjektDateiName, g_projekt, enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False)
+                Serialisierer.Speichere(g_projekt.ProjektdateiNameMitPfad, g_projekt, enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False)
             End If
 
             Return True
@@ -181,8 +181,8 @@ Partial Public Module ModPVscout
 
         Dim returnwert As String = String.Empty
 
-        If g_projekt.PVScoutProjektDateiName <> "" Then
-            returnwert = g_projekt.PVScoutProjektDateiName
+        If g_projekt.ProjektdateiNameMitPfad <> "" Then
+            returnwert = g_projekt.ProjektdateiNameMitPfad
             Return returnwert
         End If
 
@@ -217,8 +217,8 @@ Partial Public Module ModPVscout
 
         Dim returnwert As String = String.Empty
 
-        If g_projekt.PVScoutProjektDateiName <> "" Then
-            returnwert = g_projekt.PVScoutProjektDateiName
+        If g_projekt.ProjektdateiNameMitPfad <> "" Then
+            returnwert = g_projekt.ProjektdateiNameMitPfad
         Else
             If g_projekt.ProjektDaten IsNot Nothing Then
                 returnwert = g_projekt.ProjektDaten.Projektname

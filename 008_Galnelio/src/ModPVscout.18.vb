@@ -245,7 +245,7 @@ Partial Module ModPVscout
             End If
 
             ' The path and file name are set only after every file check has passed.
-            g_projekt.setPfadProjekt(p_str)
+            g_projekt.ProjektdateiNameMitPfad = p_str
             getFrmMain().setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
             m_Projektdateiname = getFrmMain().getProjektdateiname(p_str)
             CType(getFrmMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)

@@ -155,8 +155,8 @@ Partial Module ModPVscout
         _Erg = Nothing
         'PruefBlock ermitteln 
         If Len(p_Pfad) > 4 Then
-            Dim fehlerMessage = Mid(p_Pfad, Len(p_Pfad) - 4, 4)
-            _Erg = fehlerMessage = ".vsp"
+            Dim fehlerMessage = Mid(p_Pfad, Len(p_Pfad) - 3, 4)
+            _Erg = fehlerMessage = ApplicationFileInfo.Dateiendung
         End If
 
         'PruefBlock überprüfen

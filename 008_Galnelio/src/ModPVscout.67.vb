@@ -201,14 +201,14 @@ Partial Public Module ModPVscout
     Public Function getProjektdateiendung() As String
         Dim exstr As String = String.Empty
         Dim str() As String
-        Dim value As String = getProjektdateiendungPattern()
+        Dim value As String = ApplicationFileInfo.FileFilter
 
-        ' The pattern is split at "|". The first entry matching "*.vpb" is returned without "*.",
-        ' e.g. "Projekt|*.vpb" gives "vpb". With no match the function returns Nothing.
+        ' The pattern is split at "|". The first entry matching "*.pvs" is returned without "*.",
+        ' e.g. "Projekt|*.pvs" gives "pvs". With no match the function returns Nothing.
         str = value.Split("|")
 
         For Each s As String In str
-            If s Like "*.vpb" Then
+            If s Like "*" & ApplicationFileInfo.Dateiendung Then
                 Return s.Replace("*.", String.Empty)
             End If
         Next

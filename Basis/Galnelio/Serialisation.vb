@@ -57,6 +57,39 @@ Namespace Galnelio
         End Function
 
         ''' <summary>
+        ''' Schreibt p_Objekt nach p_Pfad (Datei oder Ordner) wie Galnelio.Helper.XML.Serialisation(Of T);
+        ''' eine Dateiendung, die mit "." beginnt, wird an einen Dateinamen ohne Endung angehängt.
+        ''' </summary>
+        Public Function startSerialize(Of T)(ByVal p_Pfad As String, ByVal p_Objekt As T,
+                                             Optional ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType = Galnelio.Helper.XML.enumSerialisationType.XML,
+                                             Optional ByVal p_Dateiendung As String = Nothing) As Boolean
+            Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(mitDateiendung(p_Pfad, p_Dateiendung), p_Objekt, p_Typ, False)
+        End Function
+
+        ''' <summary>
+        ''' Liest das Objekt aus p_Pfad (Datei oder Ordner) wie Galnelio.Helper.XML.Serialisation(Of T).
+        ''' </summary>
+        Public Sub startDeSerialize(Of T)(ByVal p_Pfad As String, ByRef r_Objekt As T,
+                                          Optional ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType = Galnelio.Helper.XML.enumSerialisationType.XML,
+                                          Optional ByVal p_Dateiendung As String = Nothing)
+            Galnelio.Helper.XML.Serialisation(Of T).startDeSerialize(mitDateiendung(p_Pfad, p_Dateiendung), r_Objekt, p_Typ, False)
+        End Sub
+
+        Private Shared Function mitDateiendung(ByVal p_Pfad As String, ByVal p_Dateiendung As String) As String
+            If String.IsNullOrEmpty(p_Dateiendung) OrElse Not p_Dateiendung.StartsWith(".") Then Return p_Pfad
+            If p_Pfad.EndsWith(p_Dateiendung, StringComparison.OrdinalIgnoreCase) Then Return p_Pfad
+            Return p_Pfad & p_Dateiendung
+        End Function
+
+        ''' <summary>
+        ''' Entschlüsselt und entpackt die Datei mit dem Schlüssel dieses Serialisierers und gibt ihren
+        ''' Text als StreamReader zurück (wie getDecryptedDecompressedFile).
+        ''' </summary>
+        Public Function Deserialize(ByVal p_Datei As String, ByVal p_Fehlermeldung As Boolean) As Object
+            Return getDecryptedDecompressedFile(p_Datei, m_Encoding)
+        End Function
+
+        ''' <summary>
         ''' XML-Serialisierung von Objekten.
         ''' </summary>
         Public Class Serialisierung

@@ -38,7 +38,7 @@ Public Class ProjektverlaufListe
                                 ' Only children with this local name become entries, read by
                                 ' Projektverlauf.ReadXml. Any other child element is consumed as
                                 ' text and skipped.
-                                Case "ProjektverlaufListe"
+                                Case CnXmlNode.Projektverlauf
                                     Dim obj As New Projektverlauf
                                     obj.ReadXml(reader)
                                     Me.List.Add(obj)

@@ -47,7 +47,7 @@ Namespace Galnelio.Helper
         ''' </summary>
         Public Function ImageToXMLString(ByVal p_image As Image) As String
             If p_image Is Nothing Then Return String.Empty
-            Using stream As New IO.MemoryStream()
+            Using stream As New System.IO.MemoryStream()
                 p_image.Save(stream, Imaging.ImageFormat.Png)
                 Return Convert.ToBase64String(stream.ToArray())
             End Using
@@ -59,7 +59,7 @@ Namespace Galnelio.Helper
         Public Function XMLStringToImage(ByVal p_value As String) As Image
             If String.IsNullOrEmpty(p_value) Then Return Nothing
             Try
-                Dim stream As New IO.MemoryStream(Convert.FromBase64String(p_value))
+                Dim stream As New System.IO.MemoryStream(Convert.FromBase64String(p_value))
                 Return Image.FromStream(stream)
             Catch ex As Exception
                 Return Nothing
