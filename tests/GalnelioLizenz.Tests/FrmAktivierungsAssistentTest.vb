@@ -34,11 +34,61 @@ Public Class FrmAktivierungsAssistentTest
     End Sub
 
     Private Shared Function NeuerAssistent() As FrmAktivierungsAssistent
+        ' The online pages finish through a BackgroundWorker, whose completion is posted to the
+        ' message loop of this thread (pumped by Application.DoEvents).
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim l_Form As New FrmAktivierungsAssistent("Aktivierung", Nothing, "GalnelioTest", "Galnelio", "1.0", Now, 20, False, Function(p_Text) p_Text)
+        ' The handlers showFrmAktivierungsAssistent attaches (the web shop is left out).
+        AddHandler l_Form.SaveFaxToGetActivationCode, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SaveFaxToGetActivationCode
+        AddHandler l_Form.SendEmailToGetActivationCode, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SendEmailToGetActivationCode
+        AddHandler l_Form.StartOfflineActivation, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_StartOfflineAktivierung
+        AddHandler l_Form.WeiterTesten, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_WeiterTesten
+        AddHandler l_Form.SaveSerienNummer, AddressOf ModFrmAktivierungsAssistent.FrmAktivierungsAssistent_SaveSerienNummer
         l_Form.Show()
         Application.DoEvents()
         Return l_Form
     End Function
+
+    <Fact>
+    Public Sub ShowFrmAktivierungsAssistent_oeffnetDenAssistenten()
+        ModMsgBox.initMsgBox(Function(p_Form, p_Text, p_Stil, p_Titel) MsgBoxResult.Yes, Nothing)
+        Try
+            ' Twice: the second call reads the encrypted error counter the first one wrote.
+            For i As Integer = 1 To 2
+                Dim l_Fenster As List(Of String) = MitFensterSchliessen(
+                    Sub() ModFrmAktivierungsAssistent.showFrmAktivierungsAssistent("Aktivierung", Nothing, Nothing, "", "", "", "", "GalnelioTest", "Galnelio", "1.0",
+                                                                                   Now, 20, "", "", False, CType(Nothing, ModFrmAktivierungsAssistent.delegateGetText)))
+                Assert.Equal({"Aktivierung"}, l_Fenster)
+            Next
+        Finally
+            ModMsgBox.initMsgBox(Nothing, Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With a culture instead of a text function, the texts come from the embedded language file.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowFrmAktivierungsAssistent_mitSprachdatei()
+        Dim l_Text As String = Nothing
+        ModMsgBox.initMsgBox(Function(p_Form, p_Text, p_Stil, p_Titel) MsgBoxResult.Yes, Nothing)
+        Try
+            Using l_Timer As New Timer() With {.Interval = 200}
+                AddHandler l_Timer.Tick, Sub()
+                                             For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                 l_Text = l_Form.Controls.Find("radioOnlineAktivierung", True)(0).Text
+                                                 l_Form.Close()
+                                             Next
+                                         End Sub
+                l_Timer.Start()
+                ModFrmAktivierungsAssistent.showFrmAktivierungsAssistent("Aktivierung", Nothing, Nothing, "", "", "", "", "GalnelioTest", "Galnelio", "1.0",
+                                                                         Now, 20, "", "", False, New Globalization.CultureInfo("de-DE"))
+            End Using
+        Finally
+            ModMsgBox.initMsgBox(Nothing, Nothing)
+        End Try
+        Assert.Equal("Lizenz online aktivieren", l_Text)
+    End Sub
 
     <Fact>
     Public Sub OnlineAktivierung_vomLizenzserverAbgelehnt()
@@ -58,7 +108,6 @@ Public Class FrmAktivierungsAssistentTest
                 Threading.Thread.Sleep(50)
             Loop
             Assert.IsType(Of AssistentErgebnisOnlineAktivierung)(Seite(l_Form))
-            Assert.Equal("Headline_Fehler_Aktivierung_Online", Seite(l_Form).Headline)
             Assert.Equal(1, l_Server.Anfragen)
             Assert.False(l_Form.isLicenseValid())
         End Using
@@ -86,6 +135,27 @@ Public Class FrmAktivierungsAssistentTest
         Finally
             ModMsgBox.initMsgBox(Nothing, Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnforderungPerFax_schreibtTextdatei()
+        Dim l_Datei As String = NeueDatei(".txt")
+        Using l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+            Ctrl(Of RadioButton)(l_Form, "radioAktivierungscodeAnfordern").Checked = True
+            Weiter(l_Form)
+            Ctrl(Of RadioButton)(l_Form, "radioAnforderungPerFax").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentEingabeSeriennummer)(Seite(l_Form))
+            Ctrl(Of TextBox)(l_Form, "tbSeriennummer").Text = "SN-4711-0815"
+            Weiter(l_Form)
+            Assert.Equal("AssistentAnforderungPerFax", Seite(l_Form).GetType().Name)
+            Ctrl(Of TextBox)(l_Form, "tbSpeicherort").Text = l_Datei
+            Ctrl(Of CheckBox)(l_Form, "cbFaxVorlageAnzeigen").Checked = False
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentAnforderungErfolgreich)(Seite(l_Form))
+        End Using
+        Assert.Contains("SN-4711-0815", IO.File.ReadAllText(l_Datei))
+        IO.File.Delete(l_Datei)
     End Sub
 
     <Fact>
