@@ -79,4 +79,29 @@ Public Class SerialisationTest
         Assert.Null(l_Gelesen)
     End Sub
 
+    ''' <summary>
+    ''' Die DCOptimizer-Datenbank, wie erzeugeDCOptimizerDB sie schreibt (erst Standard, dann
+    ''' komprimiert unter demselben Namen) und getDCOptimizerDatabase sie aus dem Ordner liest.
+    ''' </summary>
+    <Fact>
+    Public Sub DCOptimizerDatenbankWirdGeschriebenUndGelesen()
+        Dim l_Ordner As String = neuerOrdner()
+        Dim l_Liste As List(Of Galnelio.Artikel.DCOptimizer) = Galnelio.Artikel.DCOptimizer.getHardcodedArtikel()
+        l_Liste(0).setSmartModuleLib("P300.smart")
+        l_Liste(0).setTopLibHersteller()
+        Galnelio.Serialisation.XmlSerializer.SerializeToFile(l_Ordner & "Datenbank_DCOptimizer.dat", l_Liste, Galnelio.Helper.XML.enumSerialisationType.Standard, False)
+        Galnelio.Serialisation.XmlSerializer.SerializeToFile(l_Ordner & "Datenbank_DCOptimizer.dat", l_Liste, Galnelio.Helper.XML.enumSerialisationType.Komprimiert, False)
+
+        Dim l_Gelesen As List(Of Galnelio.Artikel.DCOptimizer) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.DCOptimizer)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.binaer, False)
+
+        Assert.Equal(l_Liste.Count, l_Gelesen.Count)
+        For i As Integer = 0 To l_Liste.Count - 1
+            Assert.Equal(l_Liste(i), l_Gelesen(i))
+            Assert.Equal(l_Liste(i).Typ, l_Gelesen(i).Typ)
+        Next
+        Assert.Equal("P300.smart", l_Gelesen(0).SmartModuleLib)
+        Assert.Equal("SolarEdge", l_Gelesen(0).TopLibHersteller)
+    End Sub
+
 End Class
