@@ -171,14 +171,14 @@ Partial Public Class Projekt
                             Me.m_FilterPVSpeicher = New Galnelio.PVGenerator.FilterPVSpeicher
                             Me.m_FilterPVSpeicher.ReadXML(p_reader)
 
-                        Case "WechselrichterArtikelNummern"
+                        Case "GewaehlteWechselrichterArtikelnummern"
                             ' The list is replaced, not appended to, so a second element discards
                             ' the first.
                             m_GewaehlteWechselrichterArtikelnummern = New List(Of String)
                             'einlesen
                             m_GewaehlteWechselrichterArtikelnummern.AddRange(Galnelio.Helper.XML.ReadStringArray(p_reader))
 
-                        Case "PVSpeicherArtikelNummern"
+                        Case "GewaehltePVSpeicherArtikelnummern"
                             m_GewaehltePVSpeicherArtikelnummern = New List(Of String)
                             'einlesen
                             m_GewaehltePVSpeicherArtikelnummern.AddRange(Galnelio.Helper.XML.ReadStringArray(p_reader))

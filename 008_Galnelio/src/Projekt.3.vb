@@ -79,13 +79,13 @@ Partial Public Class Projekt : Implements IXmlSerializable
         End If
 
         ' Programm
-        XML.WriteStartElement(writer, "Programm")
-        XML.WriteString(writer, "Programmname", Application.ProductName)
-        XML.WriteString(writer, "Programmversion", Application.ProductVersion)
-        XML.WriteString(writer, "Firma", Application.CompanyName)
+        Helper.XML.WriteStartElement(writer, "Programm")
+        Helper.XML.WriteString(writer, "Programmname", Application.ProductName)
+        Helper.XML.WriteString(writer, "Programmversion", Application.ProductVersion)
+        Helper.XML.WriteString(writer, "Firma", Application.CompanyName)
         ' Only the numeric OS version is stored, for example 6.1.7601.65536, not the edition name.
-        XML.WriteString(writer, "Betriebssystem", Environment.OSVersion.Version.ToString())
-        XML.WriteEndElement(writer)
+        Helper.XML.WriteString(writer, "Betriebssystem", Environment.OSVersion.Version.ToString())
+        Helper.XML.WriteEndElement(writer)
 
         ' The header block is flushed to the underlying output before a line break is inserted as
         ' plain whitespace between it and the settings.
@@ -96,9 +96,9 @@ Partial Public Class Projekt : Implements IXmlSerializable
         If ModPVscout.g_SettingsApplication IsNot Nothing Then
             ' Schreibe nur Einstellungen in Datei, die wirklich auch im Projekt benötigt werden.
             ModPVscout.g_SettingsApplication.s_WriteOnlySettingsForProjectFile = True
-            XML.WriteStartElement(writer, "GlobaleEinstellungen")
+            Helper.XML.WriteStartElement(writer, "GlobaleEinstellungen")
             ModPVscout.g_SettingsApplication.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
             ' The flag sits on the global settings object. It is reset right after writing so that
             ' later writes of these settings are not limited to project-relevant settings.
             ModPVscout.g_SettingsApplication.s_WriteOnlySettingsForProjectFile = False
@@ -106,37 +106,37 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         ' KUNDENDATEN
         If m_Kundendaten IsNot Nothing Then
-            XML.WriteStartElement(writer, "Kundendaten")
+            Helper.XML.WriteStartElement(writer, "Kundendaten")
             m_Kundendaten.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' ANWENDERDATEN 
         If m_Anwenderdaten IsNot Nothing Then
-            XML.WriteStartElement(writer, "Anwenderdaten")
+            Helper.XML.WriteStartElement(writer, "Anwenderdaten")
             m_Anwenderdaten.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' PROJEKTDATEN
         If m_Projektdaten IsNot Nothing Then
-            XML.WriteStartElement(writer, "Projektdaten")
+            Helper.XML.WriteStartElement(writer, "Projektdaten")
             m_Projektdaten.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' DRUCKAUSWAHL
         If m_DruckAuswahl IsNot Nothing Then
-            XML.WriteStartElement(writer, "DruckAuswahl")
+            Helper.XML.WriteStartElement(writer, "DruckAuswahl")
             m_DruckAuswahl.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' AC ANSCHLUSSPLAN
         If m_ACAnschlussplan IsNot Nothing Then
-            XML.WriteStartElement(writer, "ACAnschlussplan")
+            Helper.XML.WriteStartElement(writer, "ACAnschlussplan")
             m_ACAnschlussplan.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' DACHZEICHNUNGEN
@@ -144,45 +144,45 @@ Partial Public Class Projekt : Implements IXmlSerializable
             ' An empty roof list writes no Dachzeichnungen element at all rather than an empty
             ' one.
             If m_hashDatenDachzeichnung.Count > 0 Then
-                XML.WriteStartElement(writer, "Dachzeichnungen")
+                Helper.XML.WriteStartElement(writer, "Dachzeichnungen")
                 ' Hashtable enumeration order is not the order of Daecher, so roof drawings appear
                 ' in the file in an unspecified order. The ID keys are not written by this loop.
                 g = m_hashDatenDachzeichnung.GetEnumerator()
                 While g.MoveNext()
-                    XML.WriteStartElement(writer, "Dachzeichnung")
+                    Helper.XML.WriteStartElement(writer, "Dachzeichnung")
                     ' Each drawing writes its own content inside a Dachzeichnung element. The
                     ' surrounding Dachzeichnungen element holds all of them.
                     CType(g.Value, Galnelio.Dachzeichnung.Data.Dachzeichnung).WriteXml(writer)
-                    XML.WriteEndElement(writer)
+                    Helper.XML.WriteEndElement(writer)
                 End While
-                XML.WriteEndElement(writer)
+                Helper.XML.WriteEndElement(writer)
             End If
         End If
 
         ' STANDORT
         If m_Standort IsNot Nothing Then
-            XML.WriteStartElement(writer, "Standort")
+            Helper.XML.WriteStartElement(writer, "Standort")
             m_Standort.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' FILTER
         If m_FilterWechselrichter IsNot Nothing Then
-            XML.WriteStartElement(writer, "FilterWechselrichter")
+            Helper.XML.WriteStartElement(writer, "FilterWechselrichter")
             m_FilterWechselrichter.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If m_ObrotorArtikelOptionen IsNot Nothing Then
-            XML.WriteStartElement(writer, "ObrotorArtikelOptionen")
+            Helper.XML.WriteStartElement(writer, "ObrotorArtikelOptionen")
             m_ObrotorArtikelOptionen.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If m_FilterPVSpeicher IsNot Nothing Then
-            XML.WriteStartElement(writer, "FilterPVSpeicher")
+            Helper.XML.WriteStartElement(writer, "FilterPVSpeicher")
             m_FilterPVSpeicher.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' GEWÄHLTE ARTIKEL
@@ -204,198 +204,198 @@ Partial Public Class Projekt : Implements IXmlSerializable
         ' KOMBINATIONEN 
         ''''''''
         If Not Me.m_kombination Is Nothing Then
-            XML.WriteStartElement(writer, "Kombination")
+            Helper.XML.WriteStartElement(writer, "Kombination")
             Me.m_kombination.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Not Me.m_kombinationListe Is Nothing Then
-            XML.WriteStartElement(writer, "KombinationListe")
+            Helper.XML.WriteStartElement(writer, "KombinationListe")
             Me.m_kombinationListe.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Not Me.m_kombinationListeMitAkku Is Nothing Then
-            XML.WriteStartElement(writer, "KombinationListeMitAkku")
+            Helper.XML.WriteStartElement(writer, "KombinationListeMitAkku")
             Me.m_kombinationListeMitAkku.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' AUSLEGUNGSVERHÄLTNIS
-        XML.WriteString(writer, "AuslegungsverhaeltnisBeachten", Galnelio.XML.ConvertToString(Me.AuslegungsverhaeltnisBeachten))
+        Helper.XML.WriteString(writer, "AuslegungsverhaeltnisBeachten", Galnelio.Helper.XML.ConvertToString(Me.AuslegungsverhaeltnisBeachten))
 
-        XML.WriteString(writer, "Auslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.Auslegungsverhaeltnis))
+        Helper.XML.WriteString(writer, "Auslegungsverhaeltnis", Galnelio.Helper.XML.ConvertToString(Me.Auslegungsverhaeltnis))
 
-        XML.WriteString(writer, "AuslegungsverhaeltnisAutomatisch", Galnelio.XML.ConvertToString(Me.AuslegungsverhaeltnisAutomatisch))
+        Helper.XML.WriteString(writer, "AuslegungsverhaeltnisAutomatisch", Galnelio.Helper.XML.ConvertToString(Me.AuslegungsverhaeltnisAutomatisch))
 
         ' INNERES AUSLEGUNGSVERHÄLTNIS 
-        XML.WriteString(writer, "ManuellesAuslegungsveraheltnis", Galnelio.XML.ConvertToString(Me.m_ManuellesAuslegungsveraheltnis))
+        Helper.XML.WriteString(writer, "ManuellesAuslegungsveraheltnis", Galnelio.Helper.XML.ConvertToString(Me.m_ManuellesAuslegungsveraheltnis))
 
         ' Minimales Auslegungsverhältnis
-        XML.WriteString(writer, "MinAuslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.m_MinAuslegungsverhaeltnis))
+        Helper.XML.WriteString(writer, "MinAuslegungsverhaeltnis", Galnelio.Helper.XML.ConvertToString(Me.m_MinAuslegungsverhaeltnis))
 
         ' Maximales Auslegungsverhältnis
-        XML.WriteString(writer, "MaxAuslegungsverhaeltnis", Galnelio.XML.ConvertToString(Me.m_MaxAuslegungsverhaeltnis))
+        Helper.XML.WriteString(writer, "MaxAuslegungsverhaeltnis", Galnelio.Helper.XML.ConvertToString(Me.m_MaxAuslegungsverhaeltnis))
 
         ' EINSPEISEBEGRENZUNG
-        XML.WriteString(writer, "EinspeisebegrenzungAktiv", Galnelio.XML.ConvertToString(Me.EinspeisebegrenzungAktiv))
+        Helper.XML.WriteString(writer, "EinspeisebegrenzungAktiv", Galnelio.Helper.XML.ConvertToString(Me.EinspeisebegrenzungAktiv))
 
-        XML.WriteString(writer, "Einspeisebegrenzung_Prozent", Galnelio.XML.ConvertToString(Me.Einspeisebegrenzung_Prozent))
+        Helper.XML.WriteString(writer, "Einspeisebegrenzung_Prozent", Galnelio.Helper.XML.ConvertToString(Me.Einspeisebegrenzung_Prozent))
 
-        XML.WriteString(writer, "Einspeisebegrenzung_kW", Galnelio.XML.ConvertToString(Me.Einspeisebegrenzung_kW))
+        Helper.XML.WriteString(writer, "Einspeisebegrenzung_kW", Galnelio.Helper.XML.ConvertToString(Me.Einspeisebegrenzung_kW))
 
-        XML.WriteString(writer, "BegrenzungEinspeisewirkleistungBeachten", Galnelio.XML.ConvertToString(Me.m_BegrenzungEinspeisewirkleistungBeachten))
+        Helper.XML.WriteString(writer, "BegrenzungEinspeisewirkleistungBeachten", Galnelio.Helper.XML.ConvertToString(Me.m_BegrenzungEinspeisewirkleistungBeachten))
 
         '
         'Modultemperatur manuell
         '
-        XML.WriteString(writer, "ManuelleModulTemperatur", Galnelio.XML.ConvertToString(Me.m_ManuelleModulTemperatur))
+        Helper.XML.WriteString(writer, "ManuelleModulTemperatur", Galnelio.Helper.XML.ConvertToString(Me.m_ManuelleModulTemperatur))
 
-        XML.WriteString(writer, "MinModulTemperaturUoc", Galnelio.XML.ConvertToString(Me.m_MinModulTemperaturUoc))
+        Helper.XML.WriteString(writer, "MinModulTemperaturUoc", Galnelio.Helper.XML.ConvertToString(Me.m_MinModulTemperaturUoc))
 
-        XML.WriteString(writer, "MinModulTemperaturUmpp", Galnelio.XML.ConvertToString(Me.m_MinModulTemperaturUmpp))
+        Helper.XML.WriteString(writer, "MinModulTemperaturUmpp", Galnelio.Helper.XML.ConvertToString(Me.m_MinModulTemperaturUmpp))
 
-        XML.WriteString(writer, "MaxModulTemperatur", Galnelio.XML.ConvertToString(Me.m_MaxModulTemperatur))
+        Helper.XML.WriteString(writer, "MaxModulTemperatur", Galnelio.Helper.XML.ConvertToString(Me.m_MaxModulTemperatur))
 
         ' WETTERDATEN
         If Me.Wetterdaten IsNot Nothing Then
-            XML.WriteStartElement(writer, "Wetterdaten")
+            Helper.XML.WriteStartElement(writer, "Wetterdaten")
             Me.Wetterdaten.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Me.WetterdatenSynthese IsNot Nothing Then
-            XML.WriteStartElement(writer, "WetterdatenSynthese")
+            Helper.XML.WriteStartElement(writer, "WetterdatenSynthese")
             Me.WetterdatenSynthese.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' LASTEN
         If Me.Lastberechnung IsNot Nothing Then
-            XML.WriteStartElement(writer, "Lastberechnung")
+            Helper.XML.WriteStartElement(writer, "Lastberechnung")
             Me.Lastberechnung.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Me.Statik IsNot Nothing Then
-            XML.WriteStartElement(writer, "Statik")
+            Helper.XML.WriteStartElement(writer, "Statik")
             Me.Statik.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Me.Auflastberechnung IsNot Nothing Then
-            XML.WriteStartElement(writer, "Auflastberechnung")
+            Helper.XML.WriteStartElement(writer, "Auflastberechnung")
             Me.Auflastberechnung.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
-        XML.WriteString(writer, "Windzone", Galnelio.XML.ConvertToString(Me.Windzone))
+        Helper.XML.WriteString(writer, "Windzone", Galnelio.Helper.XML.ConvertToString(Me.Windzone))
 
-        XML.WriteString(writer, "Gelaendehoehe", Galnelio.XML.ConvertToString(Me.Gelaendehoehe))
+        Helper.XML.WriteString(writer, "Gelaendehoehe", Galnelio.Helper.XML.ConvertToString(Me.Gelaendehoehe))
 
-        XML.WriteString(writer, "Schneelast", Galnelio.XML.ConvertToString(Me.Schneelast_kN))
+        Helper.XML.WriteString(writer, "Schneelast", Galnelio.Helper.XML.ConvertToString(Me.Schneelast_kN))
 
-        XML.WriteString(writer, "Windgeschwindigkeit_Manuell", Galnelio.XML.ConvertToString(Me.m_Windgeschwindigkeit_Manuell))
+        Helper.XML.WriteString(writer, "Windgeschwindigkeit_Manuell", Galnelio.Helper.XML.ConvertToString(Me.m_Windgeschwindigkeit_Manuell))
 
         '
         'Nur Zenlalio Artikel laden und anzeigen 
         '
-        XML.WriteString(writer, "NurZenlalioArtikelAnzeigen", Galnelio.XML.ConvertToString(Me.m_NurZenlalioArtikelAnzeigen))
+        Helper.XML.WriteString(writer, "NurZenlalioArtikelAnzeigen", Galnelio.Helper.XML.ConvertToString(Me.m_NurZenlalioArtikelAnzeigen))
 
         '
         'SolarManager In Warenkorb
         '
-        XML.WriteString(writer, "SolarManager_In_Warenkorb_legen", Galnelio.XML.ConvertToString(Me.m_SolarManager_In_Warenkorb_legen))
+        Helper.XML.WriteString(writer, "SolarManager_In_Warenkorb_legen", Galnelio.Helper.XML.ConvertToString(Me.m_SolarManager_In_Warenkorb_legen))
 
-        XML.WriteString(writer, "NurStangenWareVerwenden", Galnelio.XML.ConvertToString(Me.m_NurStangenWareVerwenden))
+        Helper.XML.WriteString(writer, "NurStangenWareVerwenden", Galnelio.Helper.XML.ConvertToString(Me.m_NurStangenWareVerwenden))
 
-        XML.WriteString(writer, "SolarManager_Anzahl_Stecker", Galnelio.XML.ConvertToString(Me.m_SolarManager_Anzahl_Stecker))
+        Helper.XML.WriteString(writer, "SolarManager_Anzahl_Stecker", Galnelio.Helper.XML.ConvertToString(Me.m_SolarManager_Anzahl_Stecker))
 
         ' Schneelast 
-        XML.WriteString(writer, "SchneelastAmBoden_Manuell", Galnelio.XML.ConvertToString(Me.m_SchneelastAmBoden_Manuell))
+        Helper.XML.WriteString(writer, "SchneelastAmBoden_Manuell", Galnelio.Helper.XML.ConvertToString(Me.m_SchneelastAmBoden_Manuell))
 
         '
         'Lasteingabe manuell
         '
-        XML.WriteString(writer, "LasteingabeManuell", Galnelio.XML.ConvertToString(Me.m_LasteingabeManuell))
+        Helper.XML.WriteString(writer, "LasteingabeManuell", Galnelio.Helper.XML.ConvertToString(Me.m_LasteingabeManuell))
 
         '
         'Norddeutsches Tiefland
         '
-        XML.WriteString(writer, "NorddeutschesTiefland", Galnelio.XML.ConvertToString(Me.m_NorddeutschesTiefland))
+        Helper.XML.WriteString(writer, "NorddeutschesTiefland", Galnelio.Helper.XML.ConvertToString(Me.m_NorddeutschesTiefland))
 
-        XML.WriteString(writer, "Schnellauslegung", Galnelio.XML.ConvertToString(Me.m_Schnellauslegung))
+        Helper.XML.WriteString(writer, "Schnellauslegung", Galnelio.Helper.XML.ConvertToString(Me.m_Schnellauslegung))
 
         ''''''''''
         ' WIRTSCHAFTLICHKEIT 
         ''''''''''
         If Not Me.m_WirtProjekt Is Nothing Then
-            XML.WriteStartElement(writer, "Wirtschaftlichkeit")
+            Helper.XML.WriteStartElement(writer, "Wirtschaftlichkeit")
             Me.m_WirtProjekt.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' MonitoringArtikel 
         If Me.m_SelectedMonitoringArtikel IsNot Nothing Then
-            XML.WriteStartElement(writer, "MonitoringArtikel")
+            Helper.XML.WriteStartElement(writer, "MonitoringArtikel")
             Me.m_SelectedMonitoringArtikel.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' Länderfreigabe
         If Not Me.m_LaenderFreigabePraefix Is Nothing Then
-            XML.WriteStartElement(writer, "LaenderFreigabePraefix")
+            Helper.XML.WriteStartElement(writer, "LaenderFreigabePraefix")
             Me.m_LaenderFreigabePraefix.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' Orderdaten Dateiname 
-        XML.WriteString(writer, "OrderDataDateiMitPfad", m_OrderDataDateiMitPfad)
+        Helper.XML.WriteString(writer, "OrderDataDateiMitPfad", m_OrderDataDateiMitPfad)
 
-        XML.WriteString(writer, "BenutzeUserArtikelnummer", Galnelio.XML.ConvertToString(Me.m_BenutzeUserArtikelnummer))
+        Helper.XML.WriteString(writer, "BenutzeUserArtikelnummer", Galnelio.Helper.XML.ConvertToString(Me.m_BenutzeUserArtikelnummer))
 
-        XML.WriteString(writer, "BenutzeUserHersteller", Galnelio.XML.ConvertToString(Me.m_BenutzeUserHersteller))
+        Helper.XML.WriteString(writer, "BenutzeUserHersteller", Galnelio.Helper.XML.ConvertToString(Me.m_BenutzeUserHersteller))
 
-        XML.WriteString(writer, "BenutzeUserBeschreibung", Galnelio.XML.ConvertToString(Me.m_BenutzeUserBeschreibung))
+        Helper.XML.WriteString(writer, "BenutzeUserBeschreibung", Galnelio.Helper.XML.ConvertToString(Me.m_BenutzeUserBeschreibung))
 
         ''''''''''
         ' LASTPROFIL 
         ''''''''''
         If Me.Lastprofil IsNot Nothing Then
-            XML.WriteStartElement(writer, "Lastprofil")
+            Helper.XML.WriteStartElement(writer, "Lastprofil")
             Me.Lastprofil.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         If Me.LastprofilSpeicher IsNot Nothing Then
-            XML.WriteStartElement(writer, "LastprofilSpeicher")
+            Helper.XML.WriteStartElement(writer, "LastprofilSpeicher")
             Me.LastprofilSpeicher.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' Lastprofil TYP gewählt 
-        XML.WriteString(writer, "LastprofilTyp_Gewaehlt", Me.m_LastprofilTyp_Gewaehlt)
+        Helper.XML.WriteString(writer, "LastprofilTyp_Gewaehlt", Me.m_LastprofilTyp_Gewaehlt)
 
         ' Akku beachten 
-        XML.WriteString(writer, "Verbrauch_Akku_Beachten", Galnelio.XML.ConvertToString(Me.m_Verbrauch_Akku_Beachten))
+        Helper.XML.WriteString(writer, "Verbrauch_Akku_Beachten", Galnelio.Helper.XML.ConvertToString(Me.m_Verbrauch_Akku_Beachten))
 
         ' Lastprofil Standard gewählt 
-        XML.WriteString(writer, "Lastprofil_StandardGewaehlt", Me.m_Lastprofil_StandardGewaehlt)
+        Helper.XML.WriteString(writer, "Lastprofil_StandardGewaehlt", Me.m_Lastprofil_StandardGewaehlt)
 
-        XML.WriteString(writer, "Lastprofil_Gesamtleistung_kWh", Galnelio.XML.ConvertToString(Me.m_Lastprofil_Gesamtleistung_kWh))
+        Helper.XML.WriteString(writer, "Lastprofil_Gesamtleistung_kWh", Galnelio.Helper.XML.ConvertToString(Me.m_Lastprofil_Gesamtleistung_kWh))
 
         ' Eigenverbrauch 
-        XML.WriteString(writer, "Lastprofil_Eigenverbrauch", Galnelio.XML.ConvertToString(Me.m_Lastprofil_Eigenverbrauch))
+        Helper.XML.WriteString(writer, "Lastprofil_Eigenverbrauch", Galnelio.Helper.XML.ConvertToString(Me.m_Lastprofil_Eigenverbrauch))
 
         ' Lastprofil Eigenverbrauch als Wert von 0.0 bis 1.0
-        XML.WriteString(writer, "Lastprofil_EigenverbrauchWert", Galnelio.XML.ConvertToString(m_Lastprofil_EigenverbrauchWert))
+        Helper.XML.WriteString(writer, "Lastprofil_EigenverbrauchWert", Galnelio.Helper.XML.ConvertToString(m_Lastprofil_EigenverbrauchWert))
 
         ' Lastprofil Autarkiequote als Wert von 0.0 bis 1.0
-        XML.WriteString(writer, "Lastprofil_Autarkiequote", Galnelio.XML.ConvertToString(m_Lastprofil_AutarkiequoteWert))
+        Helper.XML.WriteString(writer, "Lastprofil_Autarkiequote", Galnelio.Helper.XML.ConvertToString(m_Lastprofil_AutarkiequoteWert))
 
-        XML.WriteString(writer, "Lastprofil_Datenjahr", Me.m_Lastprofil_Datenjahr)
+        Helper.XML.WriteString(writer, "Lastprofil_Datenjahr", Me.m_Lastprofil_Datenjahr)
 
-        XML.WriteString(writer, "LastprofilImportedPfad", Me.m_LastprofilImportedPfad)
+        Helper.XML.WriteString(writer, "LastprofilImportedPfad", Me.m_LastprofilImportedPfad)
 
         ' this statement tells the serializer which class it should use
         ' to write the load profile data
@@ -410,55 +410,55 @@ Partial Public Class Projekt : Implements IXmlSerializable
         ''''''''''
         ' ERZEUGUNGSGANG 
         ''''''''''
-        XML.WriteString(writer, "Erzeugunsgang_StandortID", Me.m_Erzeugunsgang_StandortID)
+        Helper.XML.WriteString(writer, "Erzeugunsgang_StandortID", Me.m_Erzeugunsgang_StandortID)
 
-        XML.WriteString(writer, "Erzeugungsgang_Ausrichtung_Grad", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Ausrichtung_Grad))
+        Helper.XML.WriteString(writer, "Erzeugungsgang_Ausrichtung_Grad", Galnelio.Helper.XML.ConvertToString(Me.m_Erzeugungsgang_Ausrichtung_Grad))
 
-        XML.WriteString(writer, "Erzeugungsgang_Dachneigung_Grad", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Dachneigung_Grad))
+        Helper.XML.WriteString(writer, "Erzeugungsgang_Dachneigung_Grad", Galnelio.Helper.XML.ConvertToString(Me.m_Erzeugungsgang_Dachneigung_Grad))
 
-        XML.WriteString(writer, "Erzeugungsgang_Nennleistung_W", Galnelio.XML.ConvertToString(Me.m_Erzeugungsgang_Nennleistung_W))
+        Helper.XML.WriteString(writer, "Erzeugungsgang_Nennleistung_W", Galnelio.Helper.XML.ConvertToString(Me.m_Erzeugungsgang_Nennleistung_W))
 
         If Me.m_Erzeugungsgang_PVModul IsNot Nothing Then
-            XML.WriteStartElement(writer, "Erzeugungsgang_PVModul")
+            Helper.XML.WriteStartElement(writer, "Erzeugungsgang_PVModul")
             Me.m_Erzeugungsgang_PVModul.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' Schritt 4 und 5 WR im PROJEKTDATEI Speichern
         If Me.m_SchnellauslegungWR IsNot Nothing Then
-            XML.WriteStartElement(writer, "SchnellauslegungWR")
+            Helper.XML.WriteStartElement(writer, "SchnellauslegungWR")
             Me.m_SchnellauslegungWR.WriteXml(writer)
-            XML.WriteEndElement(writer)
+            Helper.XML.WriteEndElement(writer)
         End If
 
         ' Schritt 4 und 5 PVMs im PROJEKTDATEI Speichern
         If Me.m_SchnellauslegungPVMArtNr IsNot Nothing Then
             If Me.m_SchnellauslegungPVMArtNr.Count > 0 Then
-                XML.WriteStartElement(writer, "SchnellauslegungPVMArtNr")
+                Helper.XML.WriteStartElement(writer, "SchnellauslegungPVMArtNr")
                 ' This nests an element named SchnellauslegungPVMArtNr inside another of the same
                 ' name. The article number lists above have no such wrapper, so a reader must
                 ' expect two levels here and one level there.
                 Galnelio.Helper.XML.WriteStringArray(writer, "SchnellauslegungPVMArtNr", Me.m_SchnellauslegungPVMArtNr.ToArray())
-                XML.WriteEndElement(writer)
+                Helper.XML.WriteEndElement(writer)
             End If
         End If
 
         ' PREISKALKULATION
-        XML.WriteString(writer, "Preiskalkulation_Aufschlag", Me.Preiskalkulation_Aufschlag.ToString())
+        Helper.XML.WriteString(writer, "Preiskalkulation_Aufschlag", Me.Preiskalkulation_Aufschlag.ToString())
 
-        XML.WriteString(writer, "Preiskalkulation_Rabatt", Me.Preiskalkulation_Rabatt.ToString())
+        Helper.XML.WriteString(writer, "Preiskalkulation_Rabatt", Me.Preiskalkulation_Rabatt.ToString())
 
         ' PREISKALKULATION ExtraZeilen
-        XML.WriteStartElement(writer, "Preiskalkulation_ExtraZeilen")
+        Helper.XML.WriteStartElement(writer, "Preiskalkulation_ExtraZeilen")
         ' Rows are written as flat triplets with no element per row. A reader can only pair Nr,
         ' Text and Wert by their order. Index 0 of each entry is the text and index 1 is the
         ' value.
         For Each ExtraZeile In Preiskalkulation_ExtraZeilen.Keys
-            XML.WriteString(writer, "ExtraZeileNr", ExtraZeile)
-            XML.WriteString(writer, "ExtraZeileText", Preiskalkulation_ExtraZeilen(ExtraZeile)(0))
-            XML.WriteString(writer, "ExtraZeileWert", Preiskalkulation_ExtraZeilen(ExtraZeile)(1))
+            Helper.XML.WriteString(writer, "ExtraZeileNr", ExtraZeile)
+            Helper.XML.WriteString(writer, "ExtraZeileText", Preiskalkulation_ExtraZeilen(ExtraZeile)(0))
+            Helper.XML.WriteString(writer, "ExtraZeileWert", Preiskalkulation_ExtraZeilen(ExtraZeile)(1))
         Next
-        XML.WriteEndElement(writer)
+        Helper.XML.WriteEndElement(writer)
 
     End Sub
 
