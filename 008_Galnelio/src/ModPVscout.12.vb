@@ -2,7 +2,7 @@ Imports Galnelio
 
 Partial Public Module ModPVscout
 
-    Friend g_SerializerDatenbanken As Galnelio.Serialisation
+    Friend g_SerializerDatenbanken As New Galnelio.Serialisation
 
     ''' <summary>
     ''' liest die Projektdaten vom Gui ein und überschreibt die Projektdaten im Projekt.
