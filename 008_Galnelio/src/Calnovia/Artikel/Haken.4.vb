@@ -345,15 +345,6 @@ Partial Public Class Haken
         End Set
     End Property
 
-    ''' <summary>
-    ''' The field starts at 0, so a new instance reports klein rather than nicht_definiert until a
-    ''' value is assigned.
-    ''' </summary>
-    Public Enum Variante
-        nicht_definiert = -1
-        klein = 0
-        gross = 1
-    End Enum
     Public Property KlickTopVariante() As Variante
         Get
             Return m_KlickTopVariante

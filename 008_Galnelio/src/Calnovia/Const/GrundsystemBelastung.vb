@@ -22,7 +22,7 @@ Public Class Schnittgroessenfaktoren
     ''' Schnittgroessenfaktoren fuer ein- und mehrfeldtraeger
     ''' Quelle: Anhang 3.1.1 der Lastberechnung 20091118
     ''' </summary>
-    Public Shared SchnittgroessenfaktorenFuerEinundmehrfeldtrager() As Calnovia.Schnittgroessenfaktoren
+    Public Shared SchnittgroessenfaktorenFuerEinundmehrfeldtrager() As Schnittgroessenfaktoren
     ''' <summary>
     ''' statische faktoren ermitteln
     ''' </summary>
@@ -36,7 +36,7 @@ Public Class Schnittgroessenfaktoren
         ' Calnovia.Schnittgroessenfaktoren constructor. Swapping two of them changes results
         ' without any compile error. Entry 0 alone has no negative values and has zeros at
         ' positions 3 to 6 and 9 to 10.
-        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(0) = New Calnovia.Schnittgroessenfaktoren(0.125, _
+        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(0) = New Schnittgroessenfaktoren(0.125, _
                                                                                          0.125, _
                                                                                          0, _
                                                                                          0, _
@@ -51,7 +51,7 @@ Public Class Schnittgroessenfaktoren
         ' In every entry, each pair of values (1–2, 3–4, 5–6, 7–8, 9–10, 11–12) has a second value
         ' of equal or larger magnitude. For example, here 0.07 is followed by 0.096, and -0.125 by
         ' -0.125.
-        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(1) = New Calnovia.Schnittgroessenfaktoren(0.07, _
+        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(1) = New Schnittgroessenfaktoren(0.07, _
                                                                                          0.096, _
                                                                                          0, _
                                                                                          0, _
@@ -63,7 +63,7 @@ Public Class Schnittgroessenfaktoren
                                                                                          1.25, _
                                                                                          0.625, _
                                                                                          0.625)
-        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(2) = New Calnovia.Schnittgroessenfaktoren(0.08, _
+        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(2) = New Schnittgroessenfaktoren(0.08, _
                                                                                          0.101, _
                                                                                          0.025, _
                                                                                          0.075, _
@@ -76,7 +76,7 @@ Public Class Schnittgroessenfaktoren
                                                                                          0.6, _
                                                                                          0.617)
         ' This is the last entry. Adding a fifth entry also requires raising the ReDim bound to 4.
-        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(3) = New Calnovia.Schnittgroessenfaktoren(0.077, _
+        SchnittgroessenfaktorenFuerEinundmehrfeldtrager(3) = New Schnittgroessenfaktoren(0.077, _
                                                                                          0.1, _
                                                                                          0.036, _
                                                                                          0.08, _

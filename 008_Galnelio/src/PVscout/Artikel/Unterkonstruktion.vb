@@ -18,12 +18,12 @@ Namespace PVscout.Artikel
                 m_istEinSet = value
             End Set
         End Property
-        Private m_GestellsystemArt As Typ.GestellsystemArt
-        Public Property GestellsystemArt() As Typ.GestellsystemArt
+        Private m_GestellsystemArt As Galnelio.Typ.GestellsystemArt
+        Public Property GestellsystemArt() As Galnelio.Typ.GestellsystemArt
             Get
                 Return m_GestellsystemArt
             End Get
-            Set(ByVal value As Typ.GestellsystemArt)
+            Set(ByVal value As Galnelio.Typ.GestellsystemArt)
                 m_GestellsystemArt = value
             End Set
         End Property
@@ -74,7 +74,7 @@ Namespace PVscout.Artikel
                 Case L10n.Dokumentation18214
                     ' A fresh instance is read because copies made by the copy constructor share
                     ' the same GestellsystemArt object. Reading into it would change them too.
-                    m_GestellsystemArt = New Typ.GestellsystemArt
+                    m_GestellsystemArt = New Galnelio.Typ.GestellsystemArt
                     m_GestellsystemArt.ReadXml(p_reader)
                 Case L10n.Dokumentation19902
                     ' This nested element holds base class data and is read through the base
@@ -118,7 +118,7 @@ Namespace PVscout.Artikel
             Me.GestellsystemArt = p_Unterkonstruktion.GestellsystemArt
         End Sub
 
-        Public Sub New(ByVal p_Base As Galnelio.Artikel.Artikel, p_istEinSet As Boolean, p_GestellsystemArt As Typ.GestellsystemArt)
+        Public Sub New(ByVal p_Base As Galnelio.Artikel.Artikel, p_istEinSet As Boolean, p_GestellsystemArt As Galnelio.Typ.GestellsystemArt)
             MyBase.New(p_Base)
             Me.istEinSet = p_istEinSet
             Me.GestellsystemArt = p_GestellsystemArt
