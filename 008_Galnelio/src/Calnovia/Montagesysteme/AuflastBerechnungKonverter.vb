@@ -98,13 +98,13 @@ Namespace Calnovia.Montagesysteme
             ' The first matching type wins, so the order of these checks decides the result for a
             ' system that matches more than one.
             If TypeOf (CType(dach, Galnelio.Dachzeichnung.Data.Dachzeichnung).Gestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
-                Return AluGridArt.ALU_GRID_PLUS
+                Return AluGridArt.AluGridPlus
             ElseIf TypeOf (CType(dach, Galnelio.Dachzeichnung.Data.Dachzeichnung).Gestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
-                Return AluGridArt.ALU_GRID_100_PLUS
+                Return AluGridArt.AluGrid100Plus
             ElseIf TypeOf (CType(dach, Galnelio.Dachzeichnung.Data.Dachzeichnung).Gestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid100 Then
-                Return AluGridArt.ALU_GRID_100
+                Return AluGridArt.AluGrid100
             ElseIf TypeOf (CType(dach, Galnelio.Dachzeichnung.Data.Dachzeichnung).Gestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid Then
-                Return AluGridArt.ALU_GRID
+                Return AluGridArt.AluGrid
             Else
                 ' Any other frame system aborts the whole calculation for this roof.
                 Throw New ArgumentException("Bitte den AluGridTyp übergeben")
