@@ -11,11 +11,11 @@ Namespace Galnelio.Artikel
     ''' </summary>
     <DebuggerDisplay("{Artikelnummer}")>
     Public Class Artikel
-        Implements IXmlSerializable
+        Implements IXmlSerializable, Galnelio.Interface.Artikel.IArtikel
 
-        Public Property Artikelnummer As String = String.Empty
+        Public Property Artikelnummer As String = String.Empty Implements Galnelio.Interface.Artikel.IArtikel.Artikelnummer
         Public Property BestellNummer As String = String.Empty
-        Public Property Hersteller As String = String.Empty
+        Public Property Hersteller As String = String.Empty Implements Galnelio.Interface.Artikel.IArtikel.Hersteller
         Public Property HerstellerID As String = String.Empty
         Public Property HerstellerWeb As String = String.Empty
         Public Property Beschreibung1 As ArtikelText = New ArtikelText()

@@ -290,7 +290,7 @@ Namespace Galnelio.Stueckliste
 
 
         Private m_Position As Integer = 0
-        Public Property Position() As Integer Implements BillOfMaterials.IBillOfMaterialsItem.Position
+        Public Property Position() As Integer Implements Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem.Position
             Get
                 Return Me.m_Position
             End Get
@@ -300,7 +300,7 @@ Namespace Galnelio.Stueckliste
         End Property
 
         Private m_Anzahl As Decimal = 0
-        Public Property Anzahl() As Decimal Implements BillOfMaterials.IBillOfMaterialsItem.Anzahl
+        Public Property Anzahl() As Decimal Implements Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem.Anzahl
             Get
                 Return Me.m_Anzahl
             End Get
@@ -332,7 +332,7 @@ Namespace Galnelio.Stueckliste
                 Me.m_Artikel = Value
             End Set
         End Property
-        Private Property ArtikelIBillOfMaterialsItem() As Galnelio.Interface.Artikel.IArtikel Implements BillOfMaterials.IBillOfMaterialsItem.Artikel
+        Private Property ArtikelIBillOfMaterialsItem() As Galnelio.Interface.Artikel.IArtikel Implements Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem.Artikel
             Get
                 Return Me.m_Artikel
             End Get
@@ -346,7 +346,7 @@ Namespace Galnelio.Stueckliste
         ''' <summary>
         ''' ID des DachCollections, wo diese Position liegt.
         ''' </summary>
-        Public Property DachID() As Integer Implements BillOfMaterials.IBillOfMaterialsItem.DachID
+        Public Property DachID() As Integer Implements Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem.DachID
             Get
                 Return Me.m_DachID
             End Get

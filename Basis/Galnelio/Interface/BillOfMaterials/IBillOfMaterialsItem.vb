@@ -4,6 +4,8 @@ Namespace Galnelio.Interface.BillOfMaterials
     ''' Eine Position der Stückliste.
     ''' </summary>
     Public Interface IBillOfMaterialsItem
+        Inherits Galnelio.Interface.Object.IObject
+
         Property Position As Integer
         Property Anzahl As Decimal
         Property Artikel As Galnelio.Interface.Artikel.IArtikel

@@ -1,6 +1,10 @@
 Namespace Galnelio.Interface.Object
 
+    ''' <summary>
+    ''' Ein Objekt, das sich selbst kopieren kann.
+    ''' </summary>
     Public Interface IObject
+        Function Copy() As Object
     End Interface
 
 End Namespace
