@@ -23,6 +23,15 @@ Public Class Schnittgroessenfaktoren
     ''' Quelle: Anhang 3.1.1 der Lastberechnung 20091118
     ''' </summary>
     Public Shared SchnittgroessenfaktorenFuerEinundmehrfeldtrager() As Schnittgroessenfaktoren
+
+    ''' <summary>
+    ''' Die zwölf Faktoren eines Trägers in der Reihenfolge der Tabelle, paarweise (1–2, 3–4, …).
+    ''' </summary>
+    Public ReadOnly Faktoren() As Double
+
+    Public Sub New(ByVal ParamArray p_Faktoren() As Double)
+        Faktoren = p_Faktoren
+    End Sub
     ''' <summary>
     ''' statische faktoren ermitteln
     ''' </summary>

@@ -17,6 +17,25 @@ Namespace Calnovia.Typ
             Me.m_RahmenArt = PVModulrahmen.UNBEKANNT
         End Sub
 
+        ''' <summary>
+        ''' Legt ein Klemmsystem mit allen Werten an, in der Reihenfolge der Eigenschaften.
+        ''' </summary>
+        Public Sub New(ByVal p_TextKey As String, ByVal p_NameResourceStreamIcon As String, ByVal p_SpaltZwischenDenModulen_mm As Single,
+                       ByVal p_RahmenArt As PVModulrahmen, ByVal p_ArtikelNummerVierkantmutterM8 As String, ByVal p_ArtikelNummerSperrkantring8 As String,
+                       ByVal p_InbusschraubeM8Noetig As Boolean, ByVal p_ArtikelNummerSicherheitsHakenMitte As String,
+                       ByVal p_ArtikelNummerSicherheitsHakenEndeLinks As String, ByVal p_ArtikelNummerSicherheitsHakenEndeRechts As String)
+            Me.m_TextKey = p_TextKey
+            Me.m_NameResourceStreamIcon = p_NameResourceStreamIcon
+            Me.m_SpaltZwischenDenModulen_mm = p_SpaltZwischenDenModulen_mm
+            Me.m_RahmenArt = p_RahmenArt
+            Me.m_ArtikelNummerVierkantmutterM8 = p_ArtikelNummerVierkantmutterM8
+            Me.m_ArtikelNummerSperrkantring8 = p_ArtikelNummerSperrkantring8
+            Me.m_InbusschraubeM8Noetig = p_InbusschraubeM8Noetig
+            Me.m_ArtikelNummerSicherheitsHakenMitte = p_ArtikelNummerSicherheitsHakenMitte
+            Me.m_ArtikelNummerSicherheitsHakenEndeLinks = p_ArtikelNummerSicherheitsHakenEndeLinks
+            Me.m_ArtikelNummerSicherheitsHakenEndeRechts = p_ArtikelNummerSicherheitsHakenEndeRechts
+        End Sub
+
 #Region "XML Serialisation"
 
         ''' <summary>
