@@ -37,6 +37,21 @@ Public Class GestellsystemTest
         Assert.Equal(4, ergebnis.Farbnummern.GetLength(1))
     End Sub
 
+    ' The safety factors of the ballast calculation come from the table shipped in the resources
+    ' (DIN EN 1990/NA, Tabelle A1.1): a country named in it gets its own row, any other country
+    ' the row without a code.
+    <Fact>
+    Public Sub Sicherheitsbeiwerte_nach_Land_sonst_Vorgabe()
+        Dim de = Calnovia.Montagesysteme.AluGrid.Sicherheitsbeiwerte.getSicherheitsbeiwerte("Deutschland")
+        Assert.Equal("Deutschland", de.ISO_Code)
+        Assert.Equal(0.9, de.gamma_g_guenstig)
+        Assert.Equal(1.35, de.gamma_g)
+        Assert.Equal(1.5, de.gamma_q)
+
+        Dim andere = Calnovia.Montagesysteme.AluGrid.Sicherheitsbeiwerte.getSicherheitsbeiwerte("Niederlande")
+        Assert.Equal("", andere.ISO_Code)
+    End Sub
+
     ' Rail of 5.0 m, stock lengths 2.0 m and 4.0 m, at least 0.3 m must remain beside a stock rail:
     ' 5.0 - (4.0 + 0.3) = 0.7 > 0 takes 4.0 m; the 1.0 m left fits no stock rail and becomes the
     ' cut piece.

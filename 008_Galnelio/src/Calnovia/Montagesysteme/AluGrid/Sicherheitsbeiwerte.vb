@@ -51,7 +51,7 @@ Public Class Sicherheitsbeiwerte
   Private Shared Function einlesen() As List(Of Sicherheitsbeiwerte)
     Dim ci As New CultureInfo("de-DE")
 
-    Dim sr As New System.IO.StringReader(My.Resources.Resources.Sicherheitsbeiwerte)
+    Dim sr As New System.IO.StringReader(Global.My.Resources.Resources.Sicherheitsbeiwerte)
     Dim Liste As New List(Of Sicherheitsbeiwerte)
 
     Dim zeile As String
