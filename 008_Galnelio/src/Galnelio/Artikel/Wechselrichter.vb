@@ -1,0 +1,464 @@
+Imports System.Xml
+Imports Galnelio.Datentypen
+Imports Galnelio.Interface.Elektrik
+
+Namespace Galnelio.Artikel
+
+    ''' <summary>
+    ''' Wechselrichter-Artikel mit seinen elektrischen Kennwerten und MPP-Trackern, wie die
+    ''' Auslegung (TechnischeGrenzenScout, Verschaltung) sie liest.
+    ''' </summary>
+    Public Class Wechselrichter
+        Inherits Artikel
+        Implements IWechselrichter
+
+        Private m_Bezeichnung As String = String.Empty
+        Private m_UdcMax_V As Decimal
+        Private m_UdcMin_V As Decimal
+        Private m_UmppMin_V As Decimal
+        Private m_UmppMax_V As Decimal
+        Private m_PacNenn_VA As Decimal
+        Private m_PacMax_VA As Decimal
+        Private m_PdcNenn_W As Decimal
+        Private m_AnzahlEinspeisephasen As Integer = 1
+        Private m_EtaMax_Absolute As Decimal
+        Private m_EtaEuro_Absolute As Decimal
+        Private m_EtaEuro_pro As Decimal
+        Private m_LeistungsfaktorCosPhiMin_absolut As Decimal = 1D
+        Private m_Einschaltleistung_W As Decimal
+        Private m_Eigenverbrauch_W As Decimal
+        Private m_DCFreischalter As Boolean
+        Private m_ListMPPTracker As List(Of IMPPTracker)
+
+        Public Sub New()
+            MyBase.New()
+            m_ListMPPTracker = New List(Of IMPPTracker)
+        End Sub
+
+        ''' <summary>
+        ''' Kopie (die MPP-Tracker werden mitkopiert).
+        ''' </summary>
+        Public Sub New(ByVal p_Wechselrichter As Wechselrichter)
+            MyBase.New(p_Wechselrichter)
+            m_ListMPPTracker = New List(Of IMPPTracker)
+            If p_Wechselrichter IsNot Nothing Then
+                With p_Wechselrichter
+                    m_Bezeichnung = .m_Bezeichnung
+                    m_UdcMax_V = .m_UdcMax_V
+                    m_UdcMin_V = .m_UdcMin_V
+                    m_UmppMin_V = .m_UmppMin_V
+                    m_UmppMax_V = .m_UmppMax_V
+                    m_PacNenn_VA = .m_PacNenn_VA
+                    m_PacMax_VA = .m_PacMax_VA
+                    m_PdcNenn_W = .m_PdcNenn_W
+                    m_AnzahlEinspeisephasen = .m_AnzahlEinspeisephasen
+                    m_EtaMax_Absolute = .m_EtaMax_Absolute
+                    m_EtaEuro_Absolute = .m_EtaEuro_Absolute
+                    m_EtaEuro_pro = .m_EtaEuro_pro
+                    m_LeistungsfaktorCosPhiMin_absolut = .m_LeistungsfaktorCosPhiMin_absolut
+                    m_Einschaltleistung_W = .m_Einschaltleistung_W
+                    m_Eigenverbrauch_W = .m_Eigenverbrauch_W
+                    m_DCFreischalter = .m_DCFreischalter
+                    If .m_ListMPPTracker IsNot Nothing Then
+                        For Each t As IMPPTracker In .m_ListMPPTracker
+                            Dim l_Tracker As MPPTracker = TryCast(t, MPPTracker)
+                            If l_Tracker IsNot Nothing Then
+                                m_ListMPPTracker.Add(l_Tracker.Copy())
+                            Else
+                                m_ListMPPTracker.Add(t)
+                            End If
+                        Next
+                    End If
+                End With
+            End If
+        End Sub
+
+#Region "Eigenschaften"
+        Public Property Bezeichnung As String
+            Get
+                Return m_Bezeichnung
+            End Get
+            Set(value As String)
+                m_Bezeichnung = value
+            End Set
+        End Property
+
+        ''' <summary>Maximale DC-Eingangsspannung.</summary>
+        Public Property UdcMax_V As Decimal Implements IWechselrichter.UdcMax_V
+            Get
+                Return m_UdcMax_V
+            End Get
+            Set(value As Decimal)
+                m_UdcMax_V = value
+            End Set
+        End Property
+
+        Public Property UdcMin_V As Decimal
+            Get
+                Return m_UdcMin_V
+            End Get
+            Set(value As Decimal)
+                m_UdcMin_V = value
+            End Set
+        End Property
+
+        ''' <summary>Untere Grenze des MPP-Spannungsbereichs.</summary>
+        Public Property UmppMin_V As Decimal Implements IWechselrichter.UmppMin_V
+            Get
+                Return m_UmppMin_V
+            End Get
+            Set(value As Decimal)
+                m_UmppMin_V = value
+            End Set
+        End Property
+
+        ''' <summary>Obere Grenze des MPP-Spannungsbereichs.</summary>
+        Public Property UmppMax_V As Decimal Implements IWechselrichter.UmppMax_V
+            Get
+                Return m_UmppMax_V
+            End Get
+            Set(value As Decimal)
+                m_UmppMax_V = value
+            End Set
+        End Property
+
+        ''' <summary>AC-Nennleistung (Scheinleistung).</summary>
+        Public Property PacNenn_VA As Decimal Implements IWechselrichter.PacNenn_VA
+            Get
+                Return m_PacNenn_VA
+            End Get
+            Set(value As Decimal)
+                m_PacNenn_VA = value
+            End Set
+        End Property
+
+        ''' <summary>Maximale AC-Leistung (Scheinleistung).</summary>
+        Public Property PacMax_VA As Decimal Implements IWechselrichter.PacMax_VA
+            Get
+                Return m_PacMax_VA
+            End Get
+            Set(value As Decimal)
+                m_PacMax_VA = value
+            End Set
+        End Property
+
+        ''' <summary>DC-Nennleistung.</summary>
+        Public Property PdcNenn_W As Decimal
+            Get
+                Return m_PdcNenn_W
+            End Get
+            Set(value As Decimal)
+                m_PdcNenn_W = value
+            End Set
+        End Property
+
+        Public Property AnzahlEinspeisephasen As Integer Implements IWechselrichter.AnzahlEinspeisephasen
+            Get
+                Return m_AnzahlEinspeisephasen
+            End Get
+            Set(value As Integer)
+                m_AnzahlEinspeisephasen = value
+            End Set
+        End Property
+
+        Public Property EtaMax_Absolute As Decimal
+            Get
+                Return m_EtaMax_Absolute
+            End Get
+            Set(value As Decimal)
+                m_EtaMax_Absolute = value
+            End Set
+        End Property
+
+        Public Property EtaEuro_Absolute As Decimal
+            Get
+                Return m_EtaEuro_Absolute
+            End Get
+            Set(value As Decimal)
+                m_EtaEuro_Absolute = value
+            End Set
+        End Property
+
+        Public Property EtaEuro_pro As Decimal
+            Get
+                Return m_EtaEuro_pro
+            End Get
+            Set(value As Decimal)
+                m_EtaEuro_pro = value
+            End Set
+        End Property
+
+        Public Property LeistungsfaktorCosPhiMin_absolut As Decimal
+            Get
+                Return m_LeistungsfaktorCosPhiMin_absolut
+            End Get
+            Set(value As Decimal)
+                m_LeistungsfaktorCosPhiMin_absolut = value
+            End Set
+        End Property
+
+        Public Property Einschaltleistung_W As Decimal
+            Get
+                Return m_Einschaltleistung_W
+            End Get
+            Set(value As Decimal)
+                m_Einschaltleistung_W = value
+            End Set
+        End Property
+
+        Public Property Eigenverbrauch_W As Decimal
+            Get
+                Return m_Eigenverbrauch_W
+            End Get
+            Set(value As Decimal)
+                m_Eigenverbrauch_W = value
+            End Set
+        End Property
+
+        ''' <summary>Gibt an, ob der Wechselrichter einen eingebauten DC-Freischalter hat.</summary>
+        Public Property DCFreischalter As Boolean
+            Get
+                Return m_DCFreischalter
+            End Get
+            Set(value As Boolean)
+                m_DCFreischalter = value
+            End Set
+        End Property
+
+        Public Property ListMPPTracker As List(Of IMPPTracker) Implements IWechselrichter.ListMPPTracker
+            Get
+                Return m_ListMPPTracker
+            End Get
+            Set(value As List(Of IMPPTracker))
+                m_ListMPPTracker = value
+            End Set
+        End Property
+
+        Public ReadOnly Property AnzahlMppTracker As Integer Implements IWechselrichter.AnzahlMppTracker
+            Get
+                If m_ListMPPTracker Is Nothing Then Return 0
+                Return m_ListMPPTracker.Count
+            End Get
+        End Property
+#End Region
+
+#Region "Funktionen"
+        ''' <summary>
+        ''' Summe der Anschlussklemmen aller MPP-Tracker.
+        ''' </summary>
+        Public Function getAnzahlAnschlussklemmen() As Integer Implements IWechselrichter.getAnzahlAnschlussklemmen
+            Dim l_Summe As Integer = 0
+            If m_ListMPPTracker IsNot Nothing Then
+                For Each t As IMPPTracker In m_ListMPPTracker
+                    If t IsNot Nothing Then l_Summe += t.AnzahlAnschlussklemmen
+                Next
+            End If
+            Return l_Summe
+        End Function
+
+        ''' <summary>
+        ''' Anschlussklemmen des MPP-Trackers p_IndexMPPTracker (0 für einen ungültigen Index).
+        ''' </summary>
+        Public Function getAnzahlAnschlussklemmen(ByVal p_IndexMPPTracker As Integer) As Integer
+            If m_ListMPPTracker Is Nothing OrElse p_IndexMPPTracker < 0 OrElse p_IndexMPPTracker >= m_ListMPPTracker.Count OrElse m_ListMPPTracker(p_IndexMPPTracker) Is Nothing Then
+                Return 0
+            End If
+            Return m_ListMPPTracker(p_IndexMPPTracker).AnzahlAnschlussklemmen
+        End Function
+
+        ''' <summary>
+        ''' Ein Strangwechselrichter hat je MPP-Tracker nur eine Anschlussklemme (einen String).
+        ''' </summary>
+        Public Function istStrangWechselrichter() As Boolean Implements IWechselrichter.istStrangWechselrichter
+            Return AnzahlMppTracker > 0 AndAlso getAnzahlAnschlussklemmen() <= AnzahlMppTracker
+        End Function
+
+        ''' <summary>
+        ''' Maximaler DC-Eingangsstrom: mit einem gültigen Index der des MPP-Trackers, sonst (-1,
+        ''' gebrückte Eingänge) die Summe aller MPP-Tracker.
+        ''' </summary>
+        Public Function getIdcMax_A(Optional ByVal p_IndexMPPTracker As Integer = -1) As Decimal Implements IWechselrichter.getIdcMax_A
+            If m_ListMPPTracker Is Nothing OrElse m_ListMPPTracker.Count = 0 Then Return 0
+            If p_IndexMPPTracker >= 0 AndAlso p_IndexMPPTracker < m_ListMPPTracker.Count Then
+                If m_ListMPPTracker(p_IndexMPPTracker) Is Nothing Then Return 0
+                Return m_ListMPPTracker(p_IndexMPPTracker).IdcMax_A
+            End If
+            Dim l_Summe As Decimal = 0
+            For Each t As IMPPTracker In m_ListMPPTracker
+                If t IsNot Nothing Then l_Summe += t.IdcMax_A
+            Next
+            Return l_Summe
+        End Function
+
+        ''' <summary>
+        ''' Maximale DC-Leistung bei dem Leistungsfaktor: die DC-Nennleistung, ohne sie die
+        ''' AC-Nennleistung durch den Euro-Wirkungsgrad, jeweils mal cos phi.
+        ''' </summary>
+        Public Function getPdcMax_W(ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As Decimal Implements IWechselrichter.getPdcMax_W
+            Dim l_Pdc As Decimal = m_PdcNenn_W
+            If l_Pdc <= 0 Then
+                If m_EtaEuro_Absolute > 0 Then
+                    l_Pdc = m_PacNenn_VA / m_EtaEuro_Absolute
+                Else
+                    l_Pdc = m_PacNenn_VA
+                End If
+            End If
+            If p_LeistungsfaktorCosPhi_absolut <= 0 OrElse p_LeistungsfaktorCosPhi_absolut > 1 Then
+                Return l_Pdc
+            End If
+            Return l_Pdc * p_LeistungsfaktorCosPhi_absolut
+        End Function
+
+        Public Overrides Function Copy() As Object
+            Return New Wechselrichter(Me)
+        End Function
+
+        Public Overrides Function ToString() As String
+            If Not String.IsNullOrEmpty(m_Bezeichnung) Then Return m_Bezeichnung
+            Return MyBase.ToString()
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return MyBase.GetHashCode()
+        End Function
+
+        ''' <summary>
+        ''' Gleich, wenn Artikeldaten und elektrische Kennwerte gleich sind.
+        ''' </summary>
+        Public Overloads Shared Function Equals(ByVal p_objA As Object, ByVal p_objB As Object) As Boolean
+            Dim a As Wechselrichter = TryCast(p_objA, Wechselrichter)
+            Dim b As Wechselrichter = TryCast(p_objB, Wechselrichter)
+            If a Is Nothing OrElse b Is Nothing Then Return False
+            If Not Artikel.Equals(a, b) Then Return False
+            Return a.m_Bezeichnung = b.m_Bezeichnung AndAlso a.m_UdcMax_V = b.m_UdcMax_V AndAlso a.m_UmppMin_V = b.m_UmppMin_V AndAlso _
+                   a.m_UmppMax_V = b.m_UmppMax_V AndAlso a.m_PacNenn_VA = b.m_PacNenn_VA AndAlso a.m_PacMax_VA = b.m_PacMax_VA AndAlso _
+                   a.AnzahlMppTracker = b.AnzahlMppTracker AndAlso a.getAnzahlAnschlussklemmen() = b.getAnzahlAnschlussklemmen()
+        End Function
+
+        Public Overrides Function Equals(ByVal p_obj As Object) As Boolean
+            Return Wechselrichter.Equals(Me, p_obj)
+        End Function
+#End Region
+
+#Region "XML"
+        ''' <summary>
+        ''' Liest das Element; ältere Dateien halten statt der MPP-Tracker nur deren Gesamtwerte,
+        ''' aus denen die Tracker gleichmäßig aufgeteilt werden.
+        ''' </summary>
+        Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
+            Dim l_AnzahlMppTracker As Integer = 0
+            Dim l_AnzahlAnschlussklemmen As Integer = 0
+            Dim l_IdcMax_A As Decimal = 0
+            Dim l_PdcMax_W As Decimal = 0
+
+            If p_reader.IsEmptyElement Then
+                p_reader.ReadElementString()
+                Exit Sub
+            End If
+            Dim l_Name As String = p_reader.LocalName
+            p_reader.ReadStartElement(l_Name)
+            Do Until p_reader.LocalName = l_Name And p_reader.NodeType = XmlNodeType.EndElement
+                If p_reader.NodeType = XmlNodeType.Element Then
+                    If Not ReadXmlSelect(p_reader, l_AnzahlMppTracker, l_AnzahlAnschlussklemmen, l_IdcMax_A, l_PdcMax_W) Then
+                        p_reader.Skip()
+                    End If
+                ElseIf Not p_reader.Read() Then
+                    Exit Sub
+                End If
+            Loop
+            p_reader.ReadEndElement()
+
+            If l_AnzahlMppTracker <> 0 AndAlso (m_ListMPPTracker Is Nothing OrElse m_ListMPPTracker.Count = 0) Then
+                m_ListMPPTracker = New List(Of IMPPTracker)
+                For i As Integer = 0 To l_AnzahlMppTracker - 1
+                    m_ListMPPTracker.Add(New MPPTracker(CInt(Math.Round(l_AnzahlAnschlussklemmen / l_AnzahlMppTracker)), l_IdcMax_A, Decimal.Divide(l_PdcMax_W, l_AnzahlMppTracker), l_IdcMax_A, 0, 0, 0, 0, Nothing))
+                Next
+            End If
+        End Sub
+
+        Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
+            Return ReadXmlSelect(p_reader, 0, 0, 0, 0)
+        End Function
+
+        ''' <summary>
+        ''' Liest ein Element des Wechselrichters; die Gesamtwerte älterer Dateien gehen in die
+        ''' ByRef-Parameter.
+        ''' </summary>
+        Public Overridable Overloads Function ReadXmlSelect(ByVal p_reader As XmlReader, ByRef r_tmpAnzahlMppTracker As Integer, ByRef r_tmpAnzahlAnschlussklemmen As Integer, ByRef r_tmpIdcMaxGesamtWR_A As Decimal, ByRef r_tmpPdcMaxGesamtWR_W As Decimal) As Boolean
+            Select Case p_reader.LocalName
+                Case "Bezeichnung" : m_Bezeichnung = p_reader.ReadElementString()
+                Case "UdcMax_V" : m_UdcMax_V = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "UdcMin_V" : m_UdcMin_V = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "UmppMin_V" : m_UmppMin_V = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "UmppMax_V" : m_UmppMax_V = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "PacNenn_VA" : m_PacNenn_VA = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "PacMax_VA" : m_PacMax_VA = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "PdcNenn_W" : m_PdcNenn_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "AnzahlEinspeisephasen" : m_AnzahlEinspeisephasen = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 1)
+                Case "EtaMax_Absolute" : m_EtaMax_Absolute = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "EtaEuro_Absolute" : m_EtaEuro_Absolute = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "EtaEuro_pro" : m_EtaEuro_pro = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "LeistungsfaktorCosPhiMin_absolut" : m_LeistungsfaktorCosPhiMin_absolut = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 1D)
+                Case "Einschaltleistung_W" : m_Einschaltleistung_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "Eigenverbrauch_W" : m_Eigenverbrauch_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "DCFreischalter" : m_DCFreischalter = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "ListMPPTracker"
+                    m_ListMPPTracker = New List(Of IMPPTracker)
+                    If p_reader.IsEmptyElement Then
+                        p_reader.ReadElementString()
+                    Else
+                        p_reader.ReadStartElement("ListMPPTracker")
+                        Do Until p_reader.LocalName = "ListMPPTracker" And p_reader.NodeType = XmlNodeType.EndElement
+                            If p_reader.NodeType = XmlNodeType.Element Then
+                                Dim l_Tracker As New MPPTracker()
+                                l_Tracker.ReadXml(p_reader)
+                                m_ListMPPTracker.Add(l_Tracker)
+                            ElseIf Not p_reader.Read() Then
+                                Exit Select
+                            End If
+                        Loop
+                        p_reader.ReadEndElement()
+                    End If
+                ' Gesamtwerte älterer Dateien
+                Case "AnzahlMppTracker" : r_tmpAnzahlMppTracker = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "AnzahlAnschlussklemmen" : r_tmpAnzahlAnschlussklemmen = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "IdcMax_A" : r_tmpIdcMaxGesamtWR_A = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "PdcMax_W" : r_tmpPdcMaxGesamtWR_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case Else
+                    Return MyBase.ReadXmlSelect(p_reader)
+            End Select
+            Return True
+        End Function
+
+        Public Overrides Sub WriteXml(ByVal p_writer As XmlWriter)
+            MyBase.WriteXml(p_writer)
+            p_writer.WriteElementString("Bezeichnung", m_Bezeichnung)
+            p_writer.WriteElementString("UdcMax_V", XmlConvert.ToString(m_UdcMax_V))
+            p_writer.WriteElementString("UdcMin_V", XmlConvert.ToString(m_UdcMin_V))
+            p_writer.WriteElementString("UmppMin_V", XmlConvert.ToString(m_UmppMin_V))
+            p_writer.WriteElementString("UmppMax_V", XmlConvert.ToString(m_UmppMax_V))
+            p_writer.WriteElementString("PacNenn_VA", XmlConvert.ToString(m_PacNenn_VA))
+            p_writer.WriteElementString("PacMax_VA", XmlConvert.ToString(m_PacMax_VA))
+            p_writer.WriteElementString("PdcNenn_W", XmlConvert.ToString(m_PdcNenn_W))
+            p_writer.WriteElementString("AnzahlEinspeisephasen", XmlConvert.ToString(m_AnzahlEinspeisephasen))
+            p_writer.WriteElementString("EtaMax_Absolute", XmlConvert.ToString(m_EtaMax_Absolute))
+            p_writer.WriteElementString("EtaEuro_Absolute", XmlConvert.ToString(m_EtaEuro_Absolute))
+            p_writer.WriteElementString("EtaEuro_pro", XmlConvert.ToString(m_EtaEuro_pro))
+            p_writer.WriteElementString("LeistungsfaktorCosPhiMin_absolut", XmlConvert.ToString(m_LeistungsfaktorCosPhiMin_absolut))
+            p_writer.WriteElementString("Einschaltleistung_W", XmlConvert.ToString(m_Einschaltleistung_W))
+            p_writer.WriteElementString("Eigenverbrauch_W", XmlConvert.ToString(m_Eigenverbrauch_W))
+            p_writer.WriteElementString("DCFreischalter", XmlConvert.ToString(m_DCFreischalter))
+            p_writer.WriteStartElement("ListMPPTracker")
+            If m_ListMPPTracker IsNot Nothing Then
+                For Each t As IMPPTracker In m_ListMPPTracker
+                    Dim l_Tracker As MPPTracker = TryCast(t, MPPTracker)
+                    If l_Tracker IsNot Nothing Then l_Tracker.WriteXml(p_writer)
+                Next
+            End If
+            p_writer.WriteEndElement()
+        End Sub
+#End Region
+
+    End Class
+
+End Namespace
