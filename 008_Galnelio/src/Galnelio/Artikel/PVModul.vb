@@ -299,7 +299,7 @@ Namespace Galnelio.Artikel
             Dim a As PVModul = TryCast(p_objA, PVModul)
             Dim b As PVModul = TryCast(p_objB, PVModul)
             If a Is Nothing OrElse b Is Nothing Then Return False
-            If Not Artikel.Equals(a, b) Then Return False
+            If a.Artikelnummer <> b.Artikelnummer OrElse a.Hersteller <> b.Hersteller Then Return False
             Return a.m_Pmpp_W = b.m_Pmpp_W AndAlso _
                    a.m_Uoc_V = b.m_Uoc_V AndAlso _
                    a.m_Isc_A = b.m_Isc_A AndAlso _

@@ -329,7 +329,7 @@ Namespace Galnelio.Artikel
             Dim a As Wechselrichter = TryCast(p_objA, Wechselrichter)
             Dim b As Wechselrichter = TryCast(p_objB, Wechselrichter)
             If a Is Nothing OrElse b Is Nothing Then Return False
-            If Not Artikel.Equals(a, b) Then Return False
+            If a.Artikelnummer <> b.Artikelnummer OrElse a.Hersteller <> b.Hersteller Then Return False
             Return a.m_Bezeichnung = b.m_Bezeichnung AndAlso a.m_UdcMax_V = b.m_UdcMax_V AndAlso a.m_UmppMin_V = b.m_UmppMin_V AndAlso _
                    a.m_UmppMax_V = b.m_UmppMax_V AndAlso a.m_PacNenn_VA = b.m_PacNenn_VA AndAlso a.m_PacMax_VA = b.m_PacMax_VA AndAlso _
                    a.AnzahlMppTracker = b.AnzahlMppTracker AndAlso a.getAnzahlAnschlussklemmen() = b.getAnzahlAnschlussklemmen()
