@@ -140,7 +140,7 @@ Namespace Datentypen
 
 #Region "Public Properties"
 
-        Public Property AnzahlStrings() As Integer
+        Public Property AnzahlStrings() As Integer Implements Galnelio.Interface.Strangverschaltung.Anschlussklemme.IData.AnzahlStrings
             Get
                 Return m_AnzStrings
             End Get
@@ -149,7 +149,7 @@ Namespace Datentypen
             End Set
         End Property
 
-        Public Property AnzahlModuleProString() As Integer
+        Public Property AnzahlModuleProString() As Integer Implements Galnelio.Interface.Strangverschaltung.Anschlussklemme.IData.AnzahlModuleProString
             Get
                 Return m_AnzModuleProString
             End Get

@@ -190,7 +190,7 @@ Namespace Galnelio
         ''' This method requires a stage-2 distributor and an inverter to be set, because it reads
         ''' both without checks and catches nothing.
         ''' </summary>
-        Public Overloads Function ToString(ByVal p_arrEinstrahlung() As Integer, ByVal p_arrMittTemperatur() As Decimal) As String
+        Public Shadows Function ToString(ByVal p_arrEinstrahlung() As Integer, ByVal p_arrMittTemperatur() As Decimal) As String
             Dim komp As String = String.Empty
             Dim klemme As Datentypen.Anschlussklemme
             komp = komp & "" & Me.m_ModulverteilerStufe2.Anzahl_Klemmen.ToString("") & ""

@@ -10,7 +10,7 @@ Imports Galnelio.Typ.Electrical
 Namespace Galnelio
 Partial Public Class Verschaltung
     Implements System.Xml.Serialization.IXmlSerializable
-    Implements Strangverschaltung.IVerschaltung
+    Implements [Interface].Strangverschaltung.IVerschaltung
 
 #Region "00. Variablen und Properties"
 
@@ -34,8 +34,8 @@ Partial Public Class Verschaltung
         ' under a German culture.
         strAusgabe = strAusgabe & "" & Me.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1D).ToString("0.00") & "" & Me.Anschlussklemmen.ToString
 
-        If (Not (CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter Is Nothing)) Then
-            strAusgabe = strAusgabe & CommonLib.cNewline & CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter.ToString
+        If (Not (CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter Is Nothing)) Then
+            strAusgabe = strAusgabe & CommonLib.cNewline & CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter.ToString
         End If
         strAusgabe = strAusgabe & CommonLib.cNewline
 
@@ -69,15 +69,15 @@ Partial Public Class Verschaltung
         'da sonst Informationsflut
         Select Case p_zeigeWRTyp
             Case True
-                If (Not (CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter Is Nothing)) Then
-                    strAusgabe = strAusgabe & CommonLib.cNewline & CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter.ToString
+                If (Not (CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter Is Nothing)) Then
+                    strAusgabe = strAusgabe & CommonLib.cNewline & CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter.ToString
                 End If
             Case Else
         End Select
 
         ' Unlike the optional header above, this line always dereferences the inverter, so this
         ' overload needs Wechselrichter to be set even when p_zeigeWRTyp is False.
-        intNumAnschl = DirectCast(Me, Strangverschaltung.IVerschaltung).Wechselrichter.AnzahlAnschlussklemmen
+        intNumAnschl = DirectCast(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter.AnzahlAnschlussklemmen
         ' With no terminals the text ends here, so switches and distributors are listed only for
         ' an inverter with at least one terminal.
         If intNumAnschl <= 0 Then
@@ -106,7 +106,7 @@ Partial Public Class Verschaltung
     ''' <summary>
     ''' Anschlussklemmen des Wechselrichters
     ''' </summary><value>Liste von Anschlussklemmen</value><remarks></remarks>
-    Public ReadOnly Property Anschlussklemmen As Strangverschaltung.Anschlussklemme.IDataList Implements Strangverschaltung.IVerschaltung.Anschlussklemmen
+    Public ReadOnly Property Anschlussklemmen As [Interface].Strangverschaltung.Anschlussklemme.IDataList Implements [Interface].Strangverschaltung.IVerschaltung.Anschlussklemmen
         Get
             Return Me.m_arrAnschlussklemmen
         End Get
@@ -116,7 +116,7 @@ Partial Public Class Verschaltung
     ''' This is private and only reachable through the interface, which is why the class casts Me to
     ''' IVerschaltung to read its own inverter.
     ''' </summary>
-    Private ReadOnly Property IVerschaltung_Wechselrichter As Strangverschaltung.IWechselrichter Implements Strangverschaltung.IVerschaltung.Wechselrichter
+    Private ReadOnly Property IVerschaltung_Wechselrichter As [Interface].Strangverschaltung.IWechselrichter Implements [Interface].Strangverschaltung.IVerschaltung.Wechselrichter
         Get
             Return Me.m_Analyse_Out_Wechselrichter
         End Get
@@ -139,9 +139,9 @@ Partial Public Class Verschaltung
 
         ' The inverter must be set and be an Artikel.Wechselrichter, because DirectCast and the
         ' member access do not allow anything else here.
-        If DirectCast(CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker Is Nothing Then Return
+        If DirectCast(CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker Is Nothing Then Return
         ' MPP-Tracker enthalten
-        If DirectCast(CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count <= 0 Then Return
+        If DirectCast(CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count <= 0 Then Return
 
         Dim intZaehlerAnschlussklemmen As Integer = 0
         ' Iteration über alle MPP-Tracker 
@@ -149,16 +149,16 @@ Partial Public Class Verschaltung
         ' Iteration über alle Strings des MPP-Trackers
         Dim intString As Integer
 
-        For intMPPT = 0 To DirectCast(CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count - 1
+        For intMPPT = 0 To DirectCast(CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count - 1
             ' The inner loop runs from 0 to AnzahlStringsangeschlossen inclusive, so each tracker
             ' takes that count plus one terminal positions. For example, trackers with 2 and 3
             ' strings give terminals 0 to 2 index 0 and terminals 3 to 6 index 1.
-            For intString = 0 To DirectCast(CType(Me, Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker(intMPPT).AnzahlStringsangeschlossen
+            For intString = 0 To DirectCast(CType(Me, [Interface].Strangverschaltung.IVerschaltung).Wechselrichter, Global.Galnelio.Artikel.Wechselrichter).ListMPPTracker(intMPPT).AnzahlStringsangeschlossen
                 'nur wenn Anschlussklemme vorhanden ist
                 If Me.m_arrAnschlussklemmen.Count >= intZaehlerAnschlussklemmen + 1 Then
                     If Not Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen) Is Nothing Then
                         ' Korrigiere Anschlussklemme des Wechselrichters
-                        CType(Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen), Strangverschaltung.Anschlussklemme).IndexMPPT = intMPPT
+                        CType(Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen), [Interface].Strangverschaltung.Anschlussklemme).IndexMPPT = intMPPT
                     End If
                 End If
 

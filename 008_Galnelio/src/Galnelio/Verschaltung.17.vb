@@ -20,8 +20,6 @@ Partial Public Class Verschaltung
 
 #Region "Eigenschaften"
 
-    Public Property Wechselrichter As Global.PVscout.Artikel.Wechselrichter
-
 #End Region
 
 #Region "Methoden"

@@ -11,7 +11,6 @@ Partial Public Class Verschaltung
 
 #Region "Properties"
 
-    Public EnergieErtragUndedaempft As Decimal = 0, EnergieErtragGedaempft As Decimal = 0
 
 #End Region
 

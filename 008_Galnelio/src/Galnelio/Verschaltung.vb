@@ -20,10 +20,10 @@ Partial Public Class Verschaltung
     Private m_Verkabelung As Verkabelung = Nothing
 
     Private m_YSteckerStufe As YStecker = Nothing
-    Private m_ModulverteilerStufe1 As Modulverteiler = Nothing
-    Private m_ModulverteilerStufe2 As Modulverteiler = Nothing
+    Private m_ModulverteilerStufe1 As Stufe.Modulverteiler = Nothing
+    Private m_ModulverteilerStufe2 As Stufe.Modulverteiler = Nothing
     Private m_AdapterStufe As Adapter = Nothing
-    Private m_DCFreischalterStufe As Freischalter = Nothing
+    Private m_DCFreischalterStufe As Stufe.Freischalter = Nothing
     Private m_Reduzierungskasten As Reduzierer = Nothing
 
     Private m_LeistungsfaktorCosPhi_absolut As Decimal

@@ -332,7 +332,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Uoc_VacMin_temperatur_grad_sac_Double As Decimal = p_PVModul.getUoc_V(p_TechnischeGrenzen.minTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
 
-        Dim lstStringBloekeMpp1 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp1 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
         lstStringBloekeMpp1 = getStringBlockMoeglichkeitenMPP(False, _
                                                                 p_TechnischeGrenzen.minAnzStrings, _
                                                                 p_TechnischeGrenzen.getMaxAnzStringsProMPPTracker(0), _
@@ -349,7 +349,7 @@ Public Class VerschaltungenTechnischSinnvoll
 
         Dim AnzahlModuleMpp1 As Long
 
-        For Each sb1 As Anschlussklemme In lstStringBloekeMpp1
+        For Each sb1 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp1
 
             If sb1 Is Nothing Then
                 Continue For
@@ -433,7 +433,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim Reduzierungsfaktor_MppTracker2 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent) / 100D
 
 
-        Dim lstStringBloekeMpp1 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp1 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
         lstStringBloekeMpp1 = getStringBlockMoeglichkeitenMPP(False, _
                                                               p_TechnischeGrenzen.minAnzStrings, _
                                                               p_TechnischeGrenzen.getMaxAnzStringsProMPPTracker(0), _
@@ -446,7 +446,7 @@ Public Class VerschaltungenTechnischSinnvoll
         End If
 
 
-        Dim lstStringBloekeMpp2 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp2 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
         ' The tracker 1 list starts with an empty block of 0 strings and 0 modules, so it always
         ' has at least one entry and single-tracker wirings are produced too.
         lstStringBloekeMpp2 = getStringBlockMoeglichkeitenMPP(True, _
@@ -468,9 +468,9 @@ Public Class VerschaltungenTechnischSinnvoll
         ' Tracker 1 blocks form the outer loop, so results are grouped by tracker 1 block, the
         ' empty block first. Every pair is tried: 10 blocks on tracker 0 and 11 on tracker 1 give
         ' 110 candidates before filtering.
-        For Each sb2 As Anschlussklemme In lstStringBloekeMpp2
+        For Each sb2 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp2
 
-            For Each sb1 As Anschlussklemme In lstStringBloekeMpp1
+            For Each sb1 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp1
 
                 If sb1 Is Nothing Then
                     Continue For
@@ -558,7 +558,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim Reduzierungsfaktor_MppTracker1 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent) / 100D
         Dim Reduzierungsfaktor_MppTracker2 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent) / 100D
 
-        Dim lstStringBloekeMpp1 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp1 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
 
         lstStringBloekeMpp1 = getStringBlockMoeglichkeitenMPP(False, _
                                                               p_TechnischeGrenzen.minAnzStrings, _
@@ -575,7 +575,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim AnzahlModuleMpp2 As Long
         Dim tAnzahlModuleAmWechselrichter As Long
 
-        For Each sb1 As Anschlussklemme In lstStringBloekeMpp1
+        For Each sb1 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp1
 
             If sb1 Is Nothing Then
                 Continue For
@@ -672,7 +672,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim Reduzierungsfaktor_MppTracker2 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent) / 100D
         Dim Reduzierungsfaktor_MppTracker3 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent) / 100D
 
-        Dim lstStringBloekeMpp1 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp1 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
 
         lstStringBloekeMpp1 = getStringBlockMoeglichkeitenMPP(False, _
                                                               p_TechnischeGrenzen.minAnzStrings, _
@@ -685,7 +685,7 @@ Public Class VerschaltungenTechnischSinnvoll
             Return ret
         End If
 
-        Dim lstStringBloekeMpp2 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp2 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
 
         lstStringBloekeMpp2 = getStringBlockMoeglichkeitenMPP(True, _
                                                               p_TechnischeGrenzen.minAnzStrings, _
@@ -698,7 +698,7 @@ Public Class VerschaltungenTechnischSinnvoll
             Return ret
         End If
 
-        Dim lstStringBloekeMpp3 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp3 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
 
         ' Like tracker 1, this list starts with the empty block.
         lstStringBloekeMpp3 = getStringBlockMoeglichkeitenMPP(True, _
@@ -717,11 +717,11 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim AnzahlModuleMpp3 As Long
         Dim tAnzahlModuleAmWechselrichter As Long
 
-        For Each sb3 As Anschlussklemme In lstStringBloekeMpp3
+        For Each sb3 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp3
 
-            For Each sb2 As Anschlussklemme In lstStringBloekeMpp2
+            For Each sb2 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp2
 
-                For Each sb1 As Anschlussklemme In lstStringBloekeMpp1
+                For Each sb1 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp1
 
                     If sb1 Is Nothing Then
                         Continue For
@@ -810,7 +810,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim Reduzierungsfaktor_MppTracker2 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent) / 100D
         Dim Reduzierungsfaktor_MppTracker3 As Decimal = (p_TechnischeGrenzen.minAuslegung_prozent - p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent) / 100D
 
-        Dim lstStringBloekeMpp1 As List(Of Anschlussklemme) = Nothing
+        Dim lstStringBloekeMpp1 As List(Of Global.Datentypen.Anschlussklemme) = Nothing
 
         lstStringBloekeMpp1 = getStringBlockMoeglichkeitenMPP(False, _
                                                               p_TechnischeGrenzen.minAnzStrings, _
@@ -829,7 +829,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim tAnzahlModuleAmWechselrichter As Long
 
         ' Iterates the tracker 0 list; each block is used for all three trackers.
-        For Each sb3 As Anschlussklemme In lstStringBloekeMpp1
+        For Each sb3 As Global.Datentypen.Anschlussklemme In lstStringBloekeMpp1
 
             If sb3 Is Nothing Then
                 Continue For
@@ -892,17 +892,17 @@ Public Class VerschaltungenTechnischSinnvoll
                                                       ByVal p_minAnzStrings As Integer, ByVal p_maxAnzStrings As Integer, _
                                                       ByVal p_AnzKlemmenAmMPP As Integer, _
                                                       ByVal p_minAnzModuleProString As Integer, _
-                                                      ByVal p_maxAnzModuleProString As Integer) As List(Of Anschlussklemme)
-        Dim ret As New List(Of Anschlussklemme)
+                                                      ByVal p_maxAnzModuleProString As Integer) As List(Of Global.Datentypen.Anschlussklemme)
+        Dim ret As New List(Of Global.Datentypen.Anschlussklemme)
 
         ' optional wird ein Leer Stringblock Objekt hinzugefügt
         If p_LeererStringBlockHinzufuegen = True Then
-            ret.Add(New Anschlussklemme(0, 0, 0))
+            ret.Add(New Global.Datentypen.Anschlussklemme(0, 0, 0))
         End If
 
         For i As Integer = p_minAnzStrings To Math.Min(p_maxAnzStrings, p_AnzKlemmenAmMPP)
             For j As Integer = p_minAnzModuleProString To p_maxAnzModuleProString
-                ret.Add(New Anschlussklemme(j, i, 0))
+                ret.Add(New Global.Datentypen.Anschlussklemme(j, i, 0))
             Next
         Next
 
@@ -914,17 +914,17 @@ Public Class VerschaltungenTechnischSinnvoll
     Private Shared Function getStringBlockMoeglichkeitenMPP(ByVal p_LeererStringBlockHinzufuegen As Boolean, _
                                                            ByVal p_minAnzStrings As Integer, ByVal p_maxAnzStrings As Integer, _
                                                            ByVal p_minAnzModuleProString As Integer, _
-                                                           ByVal p_maxAnzModuleProString As Integer) As List(Of Anschlussklemme)
-        Dim ret As New List(Of Anschlussklemme)
+                                                           ByVal p_maxAnzModuleProString As Integer) As List(Of Global.Datentypen.Anschlussklemme)
+        Dim ret As New List(Of Global.Datentypen.Anschlussklemme)
 
         ' optional wird ein Leer Stringblock Objekt hinzugefügt
         If p_LeererStringBlockHinzufuegen = True Then
-            ret.Add(New Anschlussklemme(0, 0, 0))
+            ret.Add(New Global.Datentypen.Anschlussklemme(0, 0, 0))
         End If
 
         For i As Integer = p_minAnzStrings To p_maxAnzStrings
             For j As Integer = p_minAnzModuleProString To p_maxAnzModuleProString
-                ret.Add(New Anschlussklemme(j, i, 0))
+                ret.Add(New Global.Datentypen.Anschlussklemme(j, i, 0))
             Next
         Next
 

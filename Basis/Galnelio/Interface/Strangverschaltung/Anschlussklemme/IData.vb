@@ -7,6 +7,7 @@ Namespace Galnelio.Interface.Strangverschaltung.Anschlussklemme
         ReadOnly Property AnzahlStrings As Integer
         ReadOnly Property AnzahlModuleProString As Integer
         Property InterneVerschaltungsIndex As Integer
+        Function KonvertToData() As Galnelio.Auslegung.Anschlussklemme.Data
     End Interface
 
 End Namespace

@@ -1,0 +1,82 @@
+Imports System.Xml
+
+Namespace Galnelio.Artikel
+
+    ''' <summary>
+    ''' DC-Freischalter zwischen Strings und Wechselrichter.
+    ''' </summary>
+    Public Class Freischalter
+        Inherits Artikel
+
+        Private m_StranganzahlMax As Integer
+        Private m_StranganzahlMax_Eingang As Integer
+        Private m_StranganzahlMax_Ausgang As Integer
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Freischalter As Freischalter)
+            MyBase.New(p_Freischalter)
+            If p_Freischalter IsNot Nothing Then
+                m_StranganzahlMax = p_Freischalter.m_StranganzahlMax
+                m_StranganzahlMax_Eingang = p_Freischalter.m_StranganzahlMax_Eingang
+                m_StranganzahlMax_Ausgang = p_Freischalter.m_StranganzahlMax_Ausgang
+            End If
+        End Sub
+
+        ''' <summary>Höchstzahl der Strings.</summary>
+        Public Property StranganzahlMax As Integer
+            Get
+                Return m_StranganzahlMax
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax = value
+            End Set
+        End Property
+
+        ''' <summary>Höchstzahl der Strings am Eingang.</summary>
+        Public Property StranganzahlMax_Eingang As Integer
+            Get
+                Return m_StranganzahlMax_Eingang
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax_Eingang = value
+            End Set
+        End Property
+
+        ''' <summary>Höchstzahl der Strings am Ausgang.</summary>
+        Public Property StranganzahlMax_Ausgang As Integer
+            Get
+                Return m_StranganzahlMax_Ausgang
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax_Ausgang = value
+            End Set
+        End Property
+
+        Public Overrides Function Copy() As Object
+            Return New Freischalter(Me)
+        End Function
+
+        Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
+            Select Case p_reader.LocalName
+                Case "StranganzahlMax" : m_StranganzahlMax = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case Else
+                    Return MyBase.ReadXmlSelect(p_reader)
+            End Select
+            Return True
+        End Function
+
+        Public Overrides Sub WriteXml(ByVal p_writer As XmlWriter)
+            MyBase.WriteXml(p_writer)
+            p_writer.WriteElementString("StranganzahlMax", XmlConvert.ToString(m_StranganzahlMax))
+            p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
+            p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
+        End Sub
+
+    End Class
+
+End Namespace

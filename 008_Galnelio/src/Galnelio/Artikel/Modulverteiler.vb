@@ -1,0 +1,96 @@
+Imports System.Xml
+
+Namespace Galnelio.Artikel
+
+    ''' <summary>
+    ''' Modulverteiler (Generatoranschlusskasten): führt Strings zusammen, wahlweise mit Strangsicherung.
+    ''' </summary>
+    Public Class Modulverteiler
+        Inherits Artikel
+
+        Private m_StranganzahlMax As Integer
+        Private m_StranganzahlMax_Eingang As Integer
+        Private m_StranganzahlMax_Ausgang As Integer
+        Private m_StrangSicherung As Boolean
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Modulverteiler As Modulverteiler)
+            MyBase.New(p_Modulverteiler)
+            If p_Modulverteiler IsNot Nothing Then
+                m_StranganzahlMax = p_Modulverteiler.m_StranganzahlMax
+                m_StranganzahlMax_Eingang = p_Modulverteiler.m_StranganzahlMax_Eingang
+                m_StranganzahlMax_Ausgang = p_Modulverteiler.m_StranganzahlMax_Ausgang
+                m_StrangSicherung = p_Modulverteiler.m_StrangSicherung
+            End If
+        End Sub
+
+        ''' <summary>Höchstzahl der Strings am Ausgang.</summary>
+        Public Property StranganzahlMax As Integer
+            Get
+                Return m_StranganzahlMax
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax = value
+            End Set
+        End Property
+
+        ''' <summary>Höchstzahl der Strings am Eingang.</summary>
+        Public Property StranganzahlMax_Eingang As Integer
+            Get
+                Return m_StranganzahlMax_Eingang
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax_Eingang = value
+            End Set
+        End Property
+
+        ''' <summary>Höchstzahl der Strings am Ausgang.</summary>
+        Public Property StranganzahlMax_Ausgang As Integer
+            Get
+                Return m_StranganzahlMax_Ausgang
+            End Get
+            Set(value As Integer)
+                m_StranganzahlMax_Ausgang = value
+            End Set
+        End Property
+
+        ''' <summary>Gibt an, ob je Strang eine Sicherung verbaut ist.</summary>
+        Public Property StrangSicherung As Boolean
+            Get
+                Return m_StrangSicherung
+            End Get
+            Set(value As Boolean)
+                m_StrangSicherung = value
+            End Set
+        End Property
+
+        Public Overrides Function Copy() As Object
+            Return New Modulverteiler(Me)
+        End Function
+
+        Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
+            Select Case p_reader.LocalName
+                Case "StranganzahlMax" : m_StranganzahlMax = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "StrangSicherung" : m_StrangSicherung = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case Else
+                    Return MyBase.ReadXmlSelect(p_reader)
+            End Select
+            Return True
+        End Function
+
+        Public Overrides Sub WriteXml(ByVal p_writer As XmlWriter)
+            MyBase.WriteXml(p_writer)
+            p_writer.WriteElementString("StranganzahlMax", XmlConvert.ToString(m_StranganzahlMax))
+            p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
+            p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
+            p_writer.WriteElementString("StrangSicherung", XmlConvert.ToString(m_StrangSicherung))
+        End Sub
+
+    End Class
+
+End Namespace

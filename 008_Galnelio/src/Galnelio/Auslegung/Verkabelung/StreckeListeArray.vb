@@ -1,0 +1,14 @@
+Namespace Galnelio.Auslegung.Verkabelung
+
+    ''' <summary>
+    ''' Datensatz aller Streckenlisten einer Verkabelung.
+    ''' </summary>
+    Public Class StreckeListeArray
+        Public ReadOnly Property StreckeListen As New List(Of StreckeList)
+
+        Public Sub addStreckeliste(ByVal p_StreckeList As StreckeList)
+            StreckeListen.Add(p_StreckeList)
+        End Sub
+    End Class
+
+End Namespace

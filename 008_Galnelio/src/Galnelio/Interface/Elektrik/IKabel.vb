@@ -1,0 +1,12 @@
+Namespace Galnelio.Interface.Elektrik
+
+    ''' <summary>
+    ''' Ein Kabel mit seinem Steckverbindersystem, der Steckerart und der Art der Strecke.
+    ''' </summary>
+    Public Interface IKabel
+        Property Anschluss As Galnelio.Typ.Anschluss
+        Property Stecker As Galnelio.Typ.Stecker
+        Property StreckenTyp As Galnelio.Typ.Strecke
+    End Interface
+
+End Namespace
