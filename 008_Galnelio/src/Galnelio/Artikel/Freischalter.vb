@@ -8,6 +8,9 @@ Namespace Galnelio.Artikel
     Public Class Freischalter
         Inherits Artikel
 
+        ''' <summary>Elementname der Freischalter-Artikel in den Stufen.</summary>
+        Public Const XMLTag As String = "PVscout.Artikel.Freischalter"
+
         Private m_StranganzahlMax As Integer
         Private m_StranganzahlMax_Eingang As Integer
         Private m_StranganzahlMax_Ausgang As Integer

@@ -5,7 +5,7 @@ Namespace Galnelio.Auslegung.Stufe
     ''' </summary>
     Public Class SteckerBuchse
         Inherits Base
-        Public Property PereferieID As Galnelio.Typ.PerepherieIndex
+        Public Property PereferieID As Integer
         Public Property Stecker As Galnelio.Artikel.Verbindung
         Public Property Buchse As Galnelio.Artikel.Verbindung
     End Class
