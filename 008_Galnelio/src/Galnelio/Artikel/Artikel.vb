@@ -34,6 +34,17 @@ Namespace Galnelio.Artikel
         End Sub
 
         ''' <summary>
+        ''' Kopierkonstruktor: übernimmt die Werte dieser Klasse von p_Artikel (mit Nothing bleibt
+        ''' der Artikel leer).
+        ''' </summary>
+        Public Sub New(ByVal p_Artikel As Artikel)
+            MyBase.New()
+            If p_Artikel IsNot Nothing Then
+                p_Artikel.CopyTo(Me, True)
+            End If
+        End Sub
+
+        ''' <summary>
         ''' Setzt die Werte des neuen Artikels.
         ''' </summary>
         Protected Sub init()
