@@ -10,6 +10,9 @@ Namespace Galnelio.Sprache
 
         Private Shared m_Instance As Sprache
 
+        ''' <summary>Die Kultur der eingestellten Sprache; ohne Einstellung die der Oberfläche.</summary>
+        Public Shared Property CurrentCultureInfo As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentUICulture
+
         Public Shared Function GetInstance() As Sprache
             If m_Instance Is Nothing Then m_Instance = New Sprache()
             Return m_Instance

@@ -5,7 +5,7 @@ Imports Galnelio.Standort.Typ
 
 Namespace Galnelio.Standort
 Partial Public Class Standort
-    Implements Xml.Serialization.IXmlSerializable
+    Implements System.Xml.Serialization.IXmlSerializable
 
 #Region "Properties"
 

@@ -7,8 +7,6 @@ Namespace Galnelio.Standort
 Partial Public Class Standort
     Implements IXmlSerializable
 
-    Public Const c_Einstrahlungsklassen As Integer = 1230
-
     Private m_Type As String    'Typ des Standortes Landwirtschaft, Industrie, Berg
     Public Property Type() As String
         Get

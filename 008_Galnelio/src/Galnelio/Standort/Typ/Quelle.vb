@@ -42,7 +42,7 @@ Partial Public Class Quelle
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function getQuelle() As Quelle()
+    Public Overloads Shared Function getQuelle() As Quelle()
         ' The bound 3 gives four elements. A new array is built on every call.
         Dim liste(3) As Quelle
         liste(0) = QUELLE_SATELIET

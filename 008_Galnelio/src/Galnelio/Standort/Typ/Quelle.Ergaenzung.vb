@@ -1,0 +1,12 @@
+Namespace Galnelio.Standort.Typ
+
+    Partial Public Class Quelle
+
+        Public Sub New(ByVal p_TextKey As String, ByVal p_Key As String)
+            m_TextKey = p_TextKey
+            m_Key = p_Key
+        End Sub
+
+    End Class
+
+End Namespace
