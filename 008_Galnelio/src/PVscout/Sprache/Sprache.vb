@@ -5,6 +5,7 @@ Namespace PVscout.Sprache
     ''' über Galnelio.Sprache.Sprache und hält die Textschlüssel, die die Typen des Programms nennen.
     ''' </summary>
     Public Class Sprache
+        Inherits Galnelio.Sprache.Sprache
 
         Public Const Klemmsysteme_ALUMINIUM As String = "Klemmsysteme_ALUMINIUM"
         Public Const Klemmsysteme_ALUMINIUM_ELOXIERT As String = "Klemmsysteme_ALUMINIUM_ELOXIERT"
