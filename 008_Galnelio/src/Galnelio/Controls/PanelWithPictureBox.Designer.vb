@@ -1,7 +1,7 @@
 Namespace Galnelio.Controls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PanelWithPictureBox
-    Inherits System.Windows.Forms.Panel
+    Inherits Panel
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -253,7 +253,7 @@ Public Class TextboxDescValueUnitConverterLanguage
     ''' </summary>
     ''' <param name="p_ZielEinheitensystem">Das Einheitensystem, welches als Grundlage des DisplayUnits dienen soll.</param>
     ''' <remarks></remarks>
-    Public Sub SetDisplayUnitToChosenSystem(ByVal p_ZielEinheitensystem As Einheitensystem)
+    Public Sub SetDisplayUnitToChosenSystem(ByVal p_ZielEinheitensystem As Einheitensystem) Implements IUnitConvertable.SetDisplayUnitToChosenSystem
         Dim DisplayUnit As Unit
 
         DisplayUnit = EinheitenSystem.getGleichwertigeEinheitImZielEinheitensystem(getDisplayUnit(), p_ZielEinheitensystem)

@@ -37,6 +37,16 @@ Namespace Galnelio.Typ
             Return New Einheitensystem() {METRISCH, IMPERIAL}
         End Function
 
+        ''' <summary>
+        ''' Die gleichwertige Einheit im Zielsystem, z. B. Zoll statt Millimeter
+        ''' (SystemOfUnits.getEqualToUnit); ohne Gegenstück Nothing.
+        ''' </summary>
+        Public Shared Function getGleichwertigeEinheitImZielEinheitensystem(ByVal p_Unit As Unit, ByVal p_ZielEinheitensystem As Einheitensystem) As Unit
+            If p_ZielEinheitensystem = IMPERIAL Then Return SystemOfUnits.getEqualToUnit(p_Unit, SystemOfUnits.enumSystemOfUnits.Imperial)
+            If p_ZielEinheitensystem = METRISCH Then Return SystemOfUnits.getEqualToUnit(p_Unit, SystemOfUnits.enumSystemOfUnits.Metrisch)
+            Return Nothing
+        End Function
+
         Public Function Copy() As Einheitensystem
             Return New Einheitensystem(m_TextKey)
         End Function

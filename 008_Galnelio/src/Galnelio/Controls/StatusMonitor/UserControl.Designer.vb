@@ -23,7 +23,7 @@ Partial Class UserControl
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.labStatusMonitorTitle = New Galnelio.Controls.LabelLanguage()
-        Me.panSpacer = New Galnelio.Panel()
+        Me.panSpacer = New Galnelio.Controls.Panel()
         Me.SuspendLayout()
         '
         'labStatusMonitorTitle
@@ -63,6 +63,6 @@ Partial Class UserControl
 
     End Sub
     Friend WithEvents labStatusMonitorTitle As Galnelio.Controls.LabelLanguage
-    Friend WithEvents panSpacer As Galnelio.Panel
+    Friend WithEvents panSpacer As Galnelio.Controls.Panel
 End Class
 End Namespace
