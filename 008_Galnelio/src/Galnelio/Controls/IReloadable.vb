@@ -1,13 +1,16 @@
 Namespace Galnelio.Controls
 
     ''' <summary>
-    ''' Ein Control, das seine Werte neu laden, zurücksetzen und speichern kann (Einstellungen,
-    ''' Projektdaten).
+    ''' Eine Ansicht, die ihre Werte aus dem Projekt neu lädt, zurücksetzt und ins Projekt speichert.
     ''' </summary>
     Public Interface IReloadable
+
         Sub ReloadMe()
+
         Sub ResetMe()
+
         Sub SaveMe()
+
     End Interface
 
 End Namespace
