@@ -17,7 +17,6 @@ Partial Public Module ModPVscout
 
    Friend g_projekt As Projekt
 
-   Public c_FirmenEinstellungen As FirmenEinstellungen
    Public Const c_AnzahlDatenbanken As Integer = 13
 
 #Region " Variablen "

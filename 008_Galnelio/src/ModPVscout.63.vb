@@ -304,7 +304,6 @@ Partial Public Module ModPVscout
 #End Region
 
 #Region "Firmenspezifische Daten"
-    Public c_FirmenEinstellungen As FirmenEinstellungen
     Private Sub initBanner(ByVal sender As Object, ByVal e As Object, ByRef r_FirmenEinstellungen As FirmenEinstellungen)
         r_FirmenEinstellungen = c_FirmenEinstellungen
     End Sub
