@@ -104,4 +104,19 @@ Public Class SerialisationTest
         Assert.Equal("SolarEdge", l_Gelesen(0).TopLibHersteller)
     End Sub
 
+    ''' <summary>
+    ''' Die Filterlisten werden mit Serialisation(Of Object) geschrieben und mit dem Listentyp
+    ''' gelesen (ModPVscout.29): der Dateiname folgt dem Typ des Objekts, beide treffen dieselbe Datei.
+    ''' </summary>
+    <Fact>
+    Public Sub MitObjectGeschriebenMitDemTypGelesen()
+        Dim l_Ordner As String = neuerOrdner()
+        Dim l_Liste As Object = preisliste()
+        Galnelio.Helper.XML.Serialisation(Of Object).startSerialize(l_Ordner, l_Liste, Galnelio.Helper.XML.enumSerialisationType.NONE, False)
+
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.NONE, False)
+        Assert.Equal(2, l_Gelesen.Count)
+    End Sub
+
 End Class
