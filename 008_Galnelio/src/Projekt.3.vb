@@ -134,24 +134,24 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         ' AC ANSCHLUSSPLAN
         If m_ACAnschlussplan IsNot Nothing Then
-            Helper.XML.WriteStartElement(writer, "ACAnschlussplan")
+            Helper.XML.WriteStartElement(writer, "ACAnschlussPlan")
             m_ACAnschlussplan.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If
 
         ' DACHZEICHNUNGEN
         If m_hashDatenDachzeichnung IsNot Nothing Then
-            ' An empty roof list writes no Dachzeichnungen element at all rather than an empty
+            ' An empty roof list writes no DatenDachzeichnungParams element at all rather than an empty
             ' one.
             If m_hashDatenDachzeichnung.Count > 0 Then
-                Helper.XML.WriteStartElement(writer, "Dachzeichnungen")
+                Helper.XML.WriteStartElement(writer, "DatenDachzeichnungParams")
                 ' Hashtable enumeration order is not the order of Daecher, so roof drawings appear
                 ' in the file in an unspecified order. The ID keys are not written by this loop.
                 g = m_hashDatenDachzeichnung.GetEnumerator()
                 While g.MoveNext()
-                    Helper.XML.WriteStartElement(writer, "Dachzeichnung")
-                    ' Each drawing writes its own content inside a Dachzeichnung element. The
-                    ' surrounding Dachzeichnungen element holds all of them.
+                    Helper.XML.WriteStartElement(writer, "Data")
+                    ' Each drawing writes its own content inside a Data element. The
+                    ' surrounding DatenDachzeichnungParams element holds all of them.
                     CType(g.Value, Galnelio.Dachzeichnung.Data.Dachzeichnung).WriteXml(writer)
                     Helper.XML.WriteEndElement(writer)
                 End While
@@ -216,7 +216,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
         End If
 
         If Not Me.m_kombinationListeMitAkku Is Nothing Then
-            Helper.XML.WriteStartElement(writer, "KombinationListeMitAkku")
+            Helper.XML.WriteStartElement(writer, "kombinationListeMitAkku")
             Me.m_kombinationListeMitAkku.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If
@@ -229,7 +229,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
         Helper.XML.WriteString(writer, "AuslegungsverhaeltnisAutomatisch", Galnelio.Helper.XML.ConvertToString(Me.AuslegungsverhaeltnisAutomatisch))
 
         ' INNERES AUSLEGUNGSVERHÄLTNIS 
-        Helper.XML.WriteString(writer, "ManuellesAuslegungsveraheltnis", Galnelio.Helper.XML.ConvertToString(Me.m_ManuellesAuslegungsveraheltnis))
+        Helper.XML.WriteString(writer, "ManuellesAuslegungsverhaeltnis", Galnelio.Helper.XML.ConvertToString(Me.m_ManuellesAuslegungsveraheltnis))
 
         ' Minimales Auslegungsverhältnis
         Helper.XML.WriteString(writer, "MinAuslegungsverhaeltnis", Galnelio.Helper.XML.ConvertToString(Me.m_MinAuslegungsverhaeltnis))
@@ -330,14 +330,14 @@ Partial Public Class Projekt : Implements IXmlSerializable
         ' WIRTSCHAFTLICHKEIT 
         ''''''''''
         If Not Me.m_WirtProjekt Is Nothing Then
-            Helper.XML.WriteStartElement(writer, "Wirtschaftlichkeit")
+            Helper.XML.WriteStartElement(writer, "WirtProjekt")
             Me.m_WirtProjekt.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If
 
         ' MonitoringArtikel 
         If Me.m_SelectedMonitoringArtikel IsNot Nothing Then
-            Helper.XML.WriteStartElement(writer, "MonitoringArtikel")
+            Helper.XML.WriteStartElement(writer, "SelectedMonitoringArtikel")
             Me.m_SelectedMonitoringArtikel.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If
@@ -374,7 +374,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
         End If
 
         ' Lastprofil TYP gewählt 
-        Helper.XML.WriteString(writer, "LastprofilTyp_Gewaehlt", Me.m_LastprofilTyp_Gewaehlt)
+        Helper.XML.WriteString(writer, "Lastprofil_TypGewaehlt", Me.m_LastprofilTyp_Gewaehlt)
 
         ' Akku beachten 
         Helper.XML.WriteString(writer, "Verbrauch_Akku_Beachten", Galnelio.Helper.XML.ConvertToString(Me.m_Verbrauch_Akku_Beachten))
@@ -382,7 +382,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
         ' Lastprofil Standard gewählt 
         Helper.XML.WriteString(writer, "Lastprofil_StandardGewaehlt", Me.m_Lastprofil_StandardGewaehlt)
 
-        Helper.XML.WriteString(writer, "Lastprofil_Gesamtleistung_kWh", Galnelio.Helper.XML.ConvertToString(Me.m_Lastprofil_Gesamtleistung_kWh))
+        Helper.XML.WriteString(writer, "LastProfil_Gesamtleistung_kWh", Galnelio.Helper.XML.ConvertToString(Me.m_Lastprofil_Gesamtleistung_kWh))
 
         ' Eigenverbrauch 
         Helper.XML.WriteString(writer, "Lastprofil_Eigenverbrauch", Galnelio.Helper.XML.ConvertToString(Me.m_Lastprofil_Eigenverbrauch))
@@ -391,7 +391,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
         Helper.XML.WriteString(writer, "Lastprofil_EigenverbrauchWert", Galnelio.Helper.XML.ConvertToString(m_Lastprofil_EigenverbrauchWert))
 
         ' Lastprofil Autarkiequote als Wert von 0.0 bis 1.0
-        Helper.XML.WriteString(writer, "Lastprofil_Autarkiequote", Galnelio.Helper.XML.ConvertToString(m_Lastprofil_AutarkiequoteWert))
+        Helper.XML.WriteString(writer, "Lastprofil_AutarkiequoteWert", Galnelio.Helper.XML.ConvertToString(m_Lastprofil_AutarkiequoteWert))
 
         Helper.XML.WriteString(writer, "Lastprofil_Datenjahr", Me.m_Lastprofil_Datenjahr)
 
@@ -450,13 +450,13 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         ' PREISKALKULATION ExtraZeilen
         Helper.XML.WriteStartElement(writer, "Preiskalkulation_ExtraZeilen")
-        ' Rows are written as flat triplets with no element per row. A reader can only pair Nr,
-        ' Text and Wert by their order. Index 0 of each entry is the text and index 1 is the
-        ' value.
+        ' Rows are written as flat triplets with no element per row. A reader can only pair Nummer,
+        ' Text and Einheit by their order. Index 0 of each entry is the text and index 1 (written
+        ' as Einheit, the slot ReadXml fills at index 1) is the value.
         For Each ExtraZeile In Preiskalkulation_ExtraZeilen.Keys
-            Helper.XML.WriteString(writer, "ExtraZeileNr", ExtraZeile)
-            Helper.XML.WriteString(writer, "ExtraZeileText", Preiskalkulation_ExtraZeilen(ExtraZeile)(0))
-            Helper.XML.WriteString(writer, "ExtraZeileWert", Preiskalkulation_ExtraZeilen(ExtraZeile)(1))
+            Helper.XML.WriteString(writer, "Preiskalkulation_ExtraZeile_Nummer", ExtraZeile)
+            Helper.XML.WriteString(writer, "Preiskalkulation_ExtraZeile_Text", Preiskalkulation_ExtraZeilen(ExtraZeile)(0))
+            Helper.XML.WriteString(writer, "Preiskalkulation_ExtraZeile_Einheit", Preiskalkulation_ExtraZeilen(ExtraZeile)(1))
         Next
         Helper.XML.WriteEndElement(writer)
 
