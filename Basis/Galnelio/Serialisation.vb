@@ -103,6 +103,17 @@ Namespace Galnelio
         End Class
 
         ''' <summary>
+        ''' Liest XML-Dateien mit Galnelio.Helper.XML.Serialisation(Of T).
+        ''' </summary>
+        Public Class XML(Of T)
+
+            Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByRef r_Objekt As T)
+                Galnelio.Helper.XML.Serialisation(Of T).startDeSerialize(p_Pfad, r_Objekt, Galnelio.Helper.XML.enumSerialisationType.XML, False)
+            End Sub
+
+        End Class
+
+        ''' <summary>
         ''' Schreibt Objekte mit Galnelio.Helper.XML.Serialisation(Of T) in eine Datei.
         ''' </summary>
         Public Class XmlSerializer

@@ -141,6 +141,18 @@ Namespace Galnelio.Helper
                 End Try
             End Sub
 
+            ''' <summary>
+            ''' Liest das Objekt aus der Datei p_Dateiname im Ordner p_Pfad; ohne Dateinamen wie
+            ''' startDeSerialize mit dem Ordner.
+            ''' </summary>
+            Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByVal p_Dateiname As String, ByRef r_Objekt As T, ByVal p_Typ As enumSerialisationType)
+                If String.IsNullOrEmpty(p_Dateiname) Then
+                    startDeSerialize(p_Pfad, r_Objekt, p_Typ, False)
+                Else
+                    startDeSerialize(Path.Combine(p_Pfad, p_Dateiname), r_Objekt, p_Typ, False)
+                End If
+            End Sub
+
             Public Shared Function getMeldungDateiDefekt(ByVal p_Datei As String) As String
                 Return "Die Datei '" & p_Datei & "' ist defekt und kann nicht gelesen werden."
             End Function
