@@ -73,7 +73,7 @@ Namespace Galnelio.Helper
             ''' Schreibt p_Objekt nach p_Pfad (Datei oder Ordner) in der Form von p_Typ; eine
             ''' vorhandene Datei wird ersetzt. Gibt True zurück, wenn die Datei geschrieben wurde.
             ''' </summary>
-            Public Shared Function startSerialize(ByVal p_Pfad As String, ByVal p_Objekt As T, ByVal p_Typ As enumSerialisationType, ByVal p_boOverwrite As Boolean) As Boolean
+            Public Shared Function startSerialize(ByVal p_Pfad As String, ByVal p_Objekt As T, Optional ByVal p_Typ As enumSerialisationType = enumSerialisationType.XML, Optional ByVal p_boOverwrite As Boolean = False) As Boolean
                 Dim l_Typ As Type = GetType(T)
                 If p_Objekt IsNot Nothing AndAlso l_Typ Is GetType(Object) Then l_Typ = p_Objekt.GetType()
                 Dim l_Datei As String = getDateinameMitPfad(p_Pfad, l_Typ)
@@ -116,7 +116,7 @@ Namespace Galnelio.Helper
             ''' r_Objekt unverändert. Eine Datei, die sich in keiner der Formen lesen lässt, wird mit
             ''' einer InvalidDataException abgewiesen.
             ''' </summary>
-            Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByRef r_Objekt As T, ByVal p_Typ As enumSerialisationType, ByVal p_boOverwrite As Boolean)
+            Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByRef r_Objekt As T, Optional ByVal p_Typ As enumSerialisationType = enumSerialisationType.XML, Optional ByVal p_boOverwrite As Boolean = False)
                 Dim l_Datei As String = getDateinameMitPfad(p_Pfad, GetType(T))
                 If Not File.Exists(l_Datei) Then Exit Sub
 
