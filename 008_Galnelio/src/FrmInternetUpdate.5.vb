@@ -200,7 +200,7 @@ Partial Public Class FrmInternetUpdate
                 ModPVscout.g_SerializerDatenbanken.startSerialize(Of Galnelio.ERP.Data)(
                         serialisationpfad,
                         dbCopy,
-                        modMain.enumSerialisationType.DESERIALIZE)
+                        Galnelio.Helper.XML.enumSerialisationType.DESERIALIZE)
             ElseIf AktuelleLizenz.IstVollversion OrElse AktuelleLizenz.IstPortable Then
                 ' und (wichtig!) nur die Artikel exportieren, die sich geändert haben
                 Dim artikels As List(Of Galnelio.Artikel.Artikel) = GetUpdatedArtikelDBs()

@@ -154,7 +154,7 @@ Namespace Galnelio.ACAnschlussplan
             ' Reads into a separate instance first and then copies its entries. Only called while
             ' m_Dic is empty, so the copy hits no duplicate keys.
             Dim x_Einspeisemanagement As EinspeiseManagementNachEEG = New EinspeiseManagementNachEEG
-            g_SerializerDatenbanken.startDeSerialize(GetEinspeisemanagementdatei(), x_Einspeisemanagement, modMain.enumSerialisationType.XMLSerialisation)
+            g_SerializerDatenbanken.startDeSerialize(GetEinspeisemanagementdatei(), x_Einspeisemanagement, Galnelio.Helper.XML.enumSerialisationType.XMLSerialisation)
             For Each zeile As KeyValuePair(Of String, EinspeiseManagementNachEEGItem) In x_Einspeisemanagement.m_Dic
                 m_Dic.Add(zeile.Key, zeile.Value)
             Next
@@ -164,7 +164,7 @@ Namespace Galnelio.ACAnschlussplan
         ''' Writes to the given path, which need not be the default file that Instance loads from.
         ''' </summary>
         Public Sub SchreibeArtikelDatenbankFuerEinspeiseManagementNachEEG(p_DateinameMitPfad As String)
-            g_SerializerDatenbanken.startSerialize(Of EinspeiseManagementNachEEG)(p_DateinameMitPfad, Me, modMain.enumSerialisationType.XMLSerialisation)
+            g_SerializerDatenbanken.startSerialize(Of EinspeiseManagementNachEEG)(p_DateinameMitPfad, Me, Galnelio.Helper.XML.enumSerialisationType.XMLSerialisation)
         End Sub
 
         Public Sub ClearArtikelDatenbankFuerEinspeiseManagementNachEEG()
