@@ -243,10 +243,10 @@ Partial Public Class FrmMain
     Private Sub mIProjektVerlaufDateiProjektOpem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' The sender must be a ToolStripMenuItemProjektverlauf, since the project path is read
-        ' from its pfad.
+        ' from its Tag (LoadProjektVerlauf puts the full path there).
         Dim currentSelectedMenuItem As ToolStripMenuItemProjektverlauf = TryCast(sender, ToolStripMenuItemProjektverlauf)
         If Not Me.AnfrageSpeichern() Then
-            ModPVscout.LadeProject(Me, currentSelectedMenuItem.pfad)
+            ModPVscout.LoadProject(CStr(currentSelectedMenuItem.Tag), False)
         End If
     End Sub
 
@@ -258,7 +258,7 @@ Partial Public Class FrmMain
 
         If Not Me.AnfrageSpeichern() Then
 
-            ModPVscout.LadeNeuesProject(Me)
+            ModPVscout.OpenProject()
 
         End If
     End Sub

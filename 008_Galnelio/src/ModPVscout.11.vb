@@ -119,7 +119,7 @@ Partial Public Module ModPVscout
             ' This runs after both success and failure, so the remembered name follows the
             ' dialog's choice even when writing failed. Cancelling returns before the Try, so it
             ' does not run then.
-            m_Projektdateiname = g_dlgMain.ermittleProjektdateiname(saveFileDialog1.FileName)
+            m_Projektdateiname = g_dlgMain.getProjektdateiname(saveFileDialog1.FileName)
         End Try
 
     End Function
@@ -171,7 +171,7 @@ Partial Public Module ModPVscout
         Finally
             If speicherort IsNot Nothing Then speicherort.Close()
 
-            m_Projektdateiname = g_dlgMain.ermittleProjektdateiname(m_Projektdateiname)
+            m_Projektdateiname = g_dlgMain.getProjektdateiname(m_Projektdateiname)
         End Try
 
     End Function
