@@ -30,7 +30,7 @@ Partial Public Class FrmMain
 
 
         ' Handlers run before the selection is cleared and the navigation is reinitialised.
-        RaiseEvent neuesProjektAnlegen(Me, New System.EventArgs)
+        RaiseEvent neuesProjektAnlegen(Me)
         ' Clears every sub-navigation selection so no item from the previous project stays
         ' highlighted.
         For Each usng As Galnelio.Controls.Navigation.UserSubNavItemGroup In CType(Me.USNaProjekt, Galnelio.Controls.Navigation.UserSubNav).UserSubNavItemGroups

@@ -220,7 +220,7 @@ Partial Public Module ModPVscout
         End If
     End Sub
 
-    Private Sub g_dlgMain_neuesProjetktAnlegen(ByVal sender As Object)
+    Private Sub g_dlgMain_neuesProjetktAnlegen(ByVal sender As Object) Handles g_dlgMain.neuesProjektAnlegen
         SchneeWindlastNeuLaden = True
 
         ' g_projekt is Nothing while g_neuesProjektNeuLaden runs, and the new project is created
