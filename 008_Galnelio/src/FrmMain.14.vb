@@ -215,7 +215,7 @@ Partial Public Class FrmMain : Inherits Form
         Dim menueElement As ToolStripMenuItemProjektverlauf
         Dim parentMenuItemfertig As Boolean = False
 
-        menueOpenFiles.DropDownItems.Clear()
+        mIDateiProjektVerlauf.DropDownItems.Clear()
 
         Try
             Serialisation(Of ProjektverlaufListe).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(True), vorhandeneOffertenObjekt, enumSerialisationType.Projektverlauf, False)
@@ -246,7 +246,7 @@ Partial Public Class FrmMain : Inherits Form
                             menueElement.ToolTipText = vorhandeneOfferte.Name & ")" & vorhandeneOfferte.From.ToString()
 
                             AddHandler menueElement.Click, AddressOf mIProjektVerlaufDateiProjektOpem_Click
-                            menueOpenFiles.DropDownItems.Add(menueElement)
+                            mIDateiProjektVerlauf.DropDownItems.Add(menueElement)
                         Else
                             vorhandeneOfferte = Nothing
                             ' Removes the entry whose file is gone, saves the shortened list and
@@ -274,12 +274,12 @@ Partial Public Class FrmMain : Inherits Form
         End Try
 
         ' Enabled only when at least one existing file of the current user was added.
-        menueOpenFiles.Enabled = parentMenuItemfertig
+        mIDateiProjektVerlauf.Enabled = parentMenuItemfertig
         ToolStripMenuItem_ProjektMappe.Enabled = parentMenuItemfertig
 
         ' In the demo version both menus stay disabled whatever the history holds.
         If isDemoVersion() Then
-            menueOpenFiles.Enabled = False
+            mIDateiProjektVerlauf.Enabled = False
             ToolStripMenuItem_ProjektMappe.Enabled = False
         End If
 

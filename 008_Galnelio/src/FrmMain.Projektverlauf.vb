@@ -20,7 +20,7 @@ Partial Public Class FrmMain
     ''' Leert das Menü der zuletzt geöffneten Projekte.
     ''' </summary>
     Public Sub leereProjektverlaufMenue()
-        menueOpenFiles.DropDownItems.Clear()
+        mIDateiProjektVerlauf.DropDownItems.Clear()
     End Sub
 
     ''' <summary>
