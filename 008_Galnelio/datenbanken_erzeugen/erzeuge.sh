@@ -1,10 +1,10 @@
 #!/bin/bash
-# Schreibt Datenbank/* mit dem Serialisierer des Programms (nach dem Bau von 008_Galnelio/src/App.vbproj).
+# Schreibt ../data/Datenbank/* mit dem Serialisierer des Programms (nach dem Bau von 008_Galnelio/src/App.vbproj).
 set -euo pipefail
 cd "$(dirname "$0")"
 BIN=$PWD/../src/bin/Debug/net48
 T=$(mktemp -d)
 mcs -nologo -out:$T/erzeuge.exe -r:$BIN/Galnelio.Basis.dll -r:$BIN/App.dll -r:System.Xml.dll erzeuge.cs
 cp $BIN/*.dll $T/
-(cd "$T" && LC_ALL=C mono erzeuge.exe "$OLDPWD/Datenbank/")
+(cd "$T" && LC_ALL=C mono erzeuge.exe "$OLDPWD/../data/Datenbank/")
 rm -rf "$T"
