@@ -28,6 +28,8 @@ Namespace Galnelio.Artikel
         Public Property VersionsNummer As Integer
         Public Property VersionsZusatzNummer As Integer
         Public Property IstEigenerArtikel As Boolean
+        ''' <summary>Ob der Artikel lieferbar ist; nicht verfügbare Artikel lassen die Auswahlen aus, wenn sie die Verfügbarkeit beachten.</summary>
+        Public Property ArtikelIstVerfuegbar As Boolean = True
 
         Public Sub New()
             MyBase.New()
@@ -52,6 +54,7 @@ Namespace Galnelio.Artikel
             VersionsNummer = 0
             VersionsZusatzNummer = 0
             IstEigenerArtikel = False
+            ArtikelIstVerfuegbar = True
         End Sub
 
         ''' <summary>
@@ -96,6 +99,7 @@ Namespace Galnelio.Artikel
             ziel.VersionsNummer = Me.VersionsNummer
             ziel.VersionsZusatzNummer = Me.VersionsZusatzNummer
             ziel.IstEigenerArtikel = Me.IstEigenerArtikel
+            ziel.ArtikelIstVerfuegbar = Me.ArtikelIstVerfuegbar
         End Sub
 
 #End Region
@@ -185,6 +189,8 @@ Namespace Galnelio.Artikel
                     VersionsZusatzNummer = XmlConvert.ToInt32(p_reader.ReadElementString())
                 Case "IstEigenerArtikel"
                     IstEigenerArtikel = XmlConvert.ToBoolean(p_reader.ReadElementString())
+                Case "ArtikelIstVerfuegbar"
+                    ArtikelIstVerfuegbar = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case Else
                     Return False
             End Select
@@ -224,6 +230,7 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("VersionsNummer", XmlConvert.ToString(VersionsNummer))
             p_writer.WriteElementString("VersionsZusatzNummer", XmlConvert.ToString(VersionsZusatzNummer))
             p_writer.WriteElementString("IstEigenerArtikel", XmlConvert.ToString(IstEigenerArtikel))
+            p_writer.WriteElementString("ArtikelIstVerfuegbar", XmlConvert.ToString(ArtikelIstVerfuegbar))
         End Sub
 
 #End Region

@@ -1,0 +1,48 @@
+Imports System.Runtime.CompilerServices
+Imports System.Xml
+
+''' <summary>
+''' Zahlen und Wahrheitswerte als kulturunabhängiger Text (wie in XML) und zurück; die Artikel
+''' schreiben und lesen ihre Werte damit.
+''' </summary>
+Public Module ModZahlenText
+
+    <Extension()>
+    Public Function ToLocaleUniversalString(ByVal p_Wert As Double) As String
+        Return XmlConvert.ToString(p_Wert)
+    End Function
+
+    <Extension()>
+    Public Function ToLocaleUniversalString(ByVal p_Wert As Decimal) As String
+        Return XmlConvert.ToString(p_Wert)
+    End Function
+
+    <Extension()>
+    Public Function ToLocaleUniversalString(ByVal p_Wert As Integer) As String
+        Return XmlConvert.ToString(p_Wert)
+    End Function
+
+    <Extension()>
+    Public Function ToLocaleUniversalString(ByVal p_Wert As Boolean) As String
+        Return XmlConvert.ToString(p_Wert)
+    End Function
+
+    ''' <summary>
+    ''' Der Text als Double; ist er keine Zahl, der Vorgabewert.
+    ''' </summary>
+    Public Function CDblOrDefault(ByVal p_Text As String, ByVal p_Vorgabe As Double) As Double
+        Dim l_Wert As Double
+        If Double.TryParse(p_Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, l_Wert) Then Return l_Wert
+        Return p_Vorgabe
+    End Function
+
+    ''' <summary>
+    ''' Der Text als Decimal; ist er keine Zahl, der Vorgabewert.
+    ''' </summary>
+    Public Function CDecOrDefault(ByVal p_Text As String, ByVal p_Vorgabe As Decimal) As Decimal
+        Dim l_Wert As Decimal
+        If Decimal.TryParse(p_Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, l_Wert) Then Return l_Wert
+        Return p_Vorgabe
+    End Function
+
+End Module
