@@ -45,4 +45,24 @@ Public Module ModZahlenText
         Return p_Vorgabe
     End Function
 
+    ''' <summary>
+    ''' Der Text als Integer; ist er keine ganze Zahl, der Vorgabewert.
+    ''' </summary>
+    Public Function CIntOrDefault(ByVal p_Text As String, ByVal p_Vorgabe As Integer) As Integer
+        Dim l_Wert As Integer
+        If Integer.TryParse(p_Text, Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture, l_Wert) Then Return l_Wert
+        Return p_Vorgabe
+    End Function
+
+    ''' <summary>
+    ''' Der Text als Wahrheitswert (true/false oder 1/0 wie in XML); sonst der Vorgabewert.
+    ''' </summary>
+    Public Function CBoolOrDefault(ByVal p_Text As String, ByVal p_Vorgabe As Boolean) As Boolean
+        Try
+            Return XmlConvert.ToBoolean(p_Text)
+        Catch ex As Exception
+            Return p_Vorgabe
+        End Try
+    End Function
+
 End Module

@@ -36,6 +36,14 @@ Namespace Galnelio.Artikel
         End Sub
 
         ''' <summary>
+        ''' Ein neuer Artikel mit den Artikeldaten (dieser Basis) von p_Artikel.
+        ''' </summary>
+        Public Sub New(ByVal p_Artikel As Artikel)
+            MyBase.New()
+            If p_Artikel IsNot Nothing Then p_Artikel.CopyTo(Me, True)
+        End Sub
+
+        ''' <summary>
         ''' Setzt die Werte des neuen Artikels.
         ''' </summary>
         Protected Sub init()
@@ -121,6 +129,18 @@ Namespace Galnelio.Artikel
         Public Overrides Function GetHashCode() As Integer
             Return If(Artikelnummer, String.Empty).GetHashCode() Xor If(Hersteller, String.Empty).GetHashCode()
         End Function
+
+        ''' <summary>
+        ''' Vergleicht wie Equals; zweimal Nothing ist gleich.
+        ''' </summary>
+        Public Shared Operator =(ByVal p_objA As Artikel, ByVal p_objB As Artikel) As Boolean
+            If p_objA Is Nothing Then Return p_objB Is Nothing
+            Return p_objA.Equals(p_objB)
+        End Operator
+
+        Public Shared Operator <>(ByVal p_objA As Artikel, ByVal p_objB As Artikel) As Boolean
+            Return Not (p_objA = p_objB)
+        End Operator
 
 #End Region
 
