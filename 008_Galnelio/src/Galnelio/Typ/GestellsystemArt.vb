@@ -38,6 +38,13 @@ Namespace Galnelio.Typ
       Me.TextKey = p_TextKey
     End Sub
 
+    ''' <summary>
+    ''' Eine Kopie mit demselben Textschlüssel.
+    ''' </summary>
+    Public Sub New(p_GestellsystemArt As GestellsystemArt)
+      Me.TextKey = p_GestellsystemArt.TextKey
+    End Sub
+
 #End Region
 
 #Region " METHODEN "
