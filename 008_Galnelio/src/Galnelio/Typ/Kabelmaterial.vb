@@ -4,26 +4,24 @@ Imports System.Xml.Serialization
 Namespace Galnelio.Typ
 
     ''' <summary>
-    ''' Leitermaterial eines Kabels mit seiner elektrischen Leitfähigkeit (Kappa bei 20 °C). Zwei
-    ''' Instanzen sind gleich, wenn ihr Textschlüssel gleich ist.
+    ''' Ja/Nein-Kabelmaterial mit Textschlüssel. Zwei Instanzen sind gleich, wenn ihr Textschlüssel
+    ''' gleich ist.
     ''' </summary>
     <DebuggerDisplay("{TextKey}")>
     Public Class Kabelmaterial
         Implements IXmlSerializable
 
-        Public Shared KUPFER As New Kabelmaterial("KUPFER", 56D)
-        Public Shared ALUMINIUM As New Kabelmaterial("ALUMINIUM", 35D)
+        Public Shared KUPFER As New Kabelmaterial("Kabelmaterial_KUPFER")
+        Public Shared ALUMINIUM As New Kabelmaterial("Kabelmaterial_ALUMINIUM")
 
         Private m_TextKey As String
-        Private m_Kappa_m_pro_ohm_qmm As Decimal
 
         Public Sub New()
             m_TextKey = String.Empty
         End Sub
 
-        Protected Sub New(ByVal p_TextKey As String, ByVal p_Kappa_m_pro_ohm_qmm As Decimal)
+        Public Sub New(ByVal p_TextKey As String)
             m_TextKey = p_TextKey
-            m_Kappa_m_pro_ohm_qmm = p_Kappa_m_pro_ohm_qmm
         End Sub
 
         Public Property TextKey() As String
@@ -36,20 +34,19 @@ Namespace Galnelio.Typ
         End Property
 
         ''' <summary>
-        ''' Elektrische Leitfähigkeit in m/(Ohm·mm²).
+        ''' Elektrische Leitfähigkeit des Leitermaterials bei 20 °C in m/(Ohm·mm²): Kupfer 56,
+        ''' Aluminium 35, ein unbekanntes Material 0.
         ''' </summary>
         Public ReadOnly Property Kappa_m_pro_ohm_qmm() As Decimal
             Get
-                Return m_Kappa_m_pro_ohm_qmm
+                If m_TextKey = KUPFER.m_TextKey Then Return 56D
+                If m_TextKey = ALUMINIUM.m_TextKey Then Return 35D
+                Return 0D
             End Get
         End Property
 
-        Public Shared Function getKabelmaterialien() As Kabelmaterial()
-            Return New Kabelmaterial() {KUPFER, ALUMINIUM}
-        End Function
-
         Public Function Copy() As Kabelmaterial
-            Return New Kabelmaterial(m_TextKey, m_Kappa_m_pro_ohm_qmm)
+            Return New Kabelmaterial(m_TextKey)
         End Function
 
         Public Overrides Function Equals(ByVal p_obj As Object) As Boolean
@@ -84,16 +81,27 @@ Namespace Galnelio.Typ
         End Function
 
         ''' <summary>
-        ''' Betritt das Element; der Aufrufer (ACAnschlussPlan.Item) liest den TextKey darin selbst
-        ''' und setzt die passende gemeinsame Instanz.
+        ''' Liest das Element TextKey; andere Kindelemente werden übersprungen.
         ''' </summary>
         Public Sub ReadXml(ByVal reader As XmlReader) Implements IXmlSerializable.ReadXml
             If reader.IsEmptyElement Then
                 reader.ReadElementString()
                 Return
             End If
-            reader.ReadStartElement(reader.LocalName)
-            reader.MoveToContent()
+            Dim l_element_name As String = reader.LocalName
+            reader.ReadStartElement(l_element_name)
+            Do Until reader.LocalName = l_element_name And reader.NodeType = XmlNodeType.EndElement
+                If reader.NodeType = XmlNodeType.Element Then
+                    If reader.LocalName = "TextKey" Then
+                        m_TextKey = reader.ReadElementString()
+                    Else
+                        reader.Skip()
+                    End If
+                ElseIf Not reader.Read() Then
+                    Return
+                End If
+            Loop
+            reader.ReadEndElement()
         End Sub
 
         Public Sub WriteXml(ByVal writer As XmlWriter) Implements IXmlSerializable.WriteXml

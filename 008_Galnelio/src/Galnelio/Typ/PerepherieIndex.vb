@@ -1,39 +1,113 @@
+Imports System.Xml
+Imports System.Xml.Serialization
+
 Namespace Galnelio.Typ
 
     ''' <summary>
-    ''' Stationen einer DC-Verkabelung, zwischen denen Kabelstrecken liegen: Wechselrichter,
-    ''' DC-Freischalter, Modulverteiler der ersten und zweiten Stufe, Y-Stecker, PV-Generator. Der
-    ''' Wert ist die Nummer, unter der Kabelstrecken und Stecker ihre Station speichern.
+    ''' Ja/Nein-PerepherieIndex mit Textschlüssel. Zwei Instanzen sind gleich, wenn ihr Textschlüssel
+    ''' gleich ist.
     ''' </summary>
-    <DebuggerDisplay("{TextKey}")> _
+    <DebuggerDisplay("{TextKey}")>
     Public Class PerepherieIndex
-        Inherits Base
+        Implements IXmlSerializable
 
-        Public Shared WR As New PerepherieIndex("PEREPHERIE_WR", 0)
-        Public Shared DCF As New PerepherieIndex("PEREPHERIE_DCF", 1)
-        Public Shared MV1 As New PerepherieIndex("PEREPHERIE_MV1", 2)
-        Public Shared MV2 As New PerepherieIndex("PEREPHERIE_MV2", 3)
-        Public Shared YST As New PerepherieIndex("PEREPHERIE_YST", 4)
-        Public Shared PV As New PerepherieIndex("PEREPHERIE_PV", 5)
+        Public Shared PV As New PerepherieIndex("PV")
+        Public Shared MV1 As New PerepherieIndex("MV1")
+        Public Shared YST As New PerepherieIndex("YST")
+        Public Shared MV2 As New PerepherieIndex("MV2")
+        Public Shared DCF As New PerepherieIndex("DCF")
+        Public Shared WR As New PerepherieIndex("WR")
 
-        Private m_Wert As Integer
+        Private Shared ReadOnly s_Reihenfolge As String() = {"PV", "MV1", "YST", "MV2", "DCF", "WR"}
+
+        Private m_TextKey As String
 
         Public Sub New()
-            MyBase.New()
+            m_TextKey = String.Empty
         End Sub
 
-        Public Sub New(ByVal p_TextKey As String, ByVal p_Wert As Integer)
-            MyBase.New(p_TextKey)
-            m_Wert = p_Wert
+        Public Sub New(ByVal p_TextKey As String)
+            m_TextKey = p_TextKey
         End Sub
 
+        Public Property TextKey() As String
+            Get
+                Return m_TextKey
+            End Get
+            Set(ByVal value As String)
+                m_TextKey = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Die Nummer der Stelle in der Kette (PV = 0 ... WR = 5), -1 für einen unbekannten Schlüssel.
+        ''' </summary>
         Public Function getWert() As Integer
-            Return m_Wert
+            Return Array.IndexOf(s_Reihenfolge, m_TextKey)
         End Function
 
-        Public Shared Function getItems() As PerepherieIndex()
-            Return New PerepherieIndex() {WR, DCF, MV1, MV2, YST, PV}
+        Public Function Copy() As PerepherieIndex
+            Return New PerepherieIndex(m_TextKey)
         End Function
+
+        Public Overrides Function Equals(ByVal p_obj As Object) As Boolean
+            Return PerepherieIndex.Equals(Me, TryCast(p_obj, PerepherieIndex))
+        End Function
+
+        Public Overloads Shared Function Equals(ByVal objA As PerepherieIndex, ByVal objB As PerepherieIndex) As Boolean
+            If objA Is objB Then Return True
+            If objA Is Nothing OrElse objB Is Nothing Then Return False
+            Return objA.m_TextKey = objB.m_TextKey
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            If m_TextKey Is Nothing Then Return 0
+            Return m_TextKey.GetHashCode()
+        End Function
+
+        Public Shared Operator =(ByVal p_objA As PerepherieIndex, ByVal p_objB As PerepherieIndex) As Boolean
+            Return PerepherieIndex.Equals(p_objA, p_objB)
+        End Operator
+
+        Public Shared Operator <>(ByVal p_objA As PerepherieIndex, ByVal p_objB As PerepherieIndex) As Boolean
+            Return Not PerepherieIndex.Equals(p_objA, p_objB)
+        End Operator
+
+        Public Overrides Function ToString() As String
+            Return Galnelio.Sprache.Sprache.getText(m_TextKey)
+        End Function
+
+        Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements IXmlSerializable.GetSchema
+            Return Nothing
+        End Function
+
+        ''' <summary>
+        ''' Liest das Element TextKey; andere Kindelemente werden übersprungen.
+        ''' </summary>
+        Public Sub ReadXml(ByVal reader As XmlReader) Implements IXmlSerializable.ReadXml
+            If reader.IsEmptyElement Then
+                reader.ReadElementString()
+                Return
+            End If
+            Dim l_element_name As String = reader.LocalName
+            reader.ReadStartElement(l_element_name)
+            Do Until reader.LocalName = l_element_name And reader.NodeType = XmlNodeType.EndElement
+                If reader.NodeType = XmlNodeType.Element Then
+                    If reader.LocalName = "TextKey" Then
+                        m_TextKey = reader.ReadElementString()
+                    Else
+                        reader.Skip()
+                    End If
+                ElseIf Not reader.Read() Then
+                    Return
+                End If
+            Loop
+            reader.ReadEndElement()
+        End Sub
+
+        Public Sub WriteXml(ByVal writer As XmlWriter) Implements IXmlSerializable.WriteXml
+            writer.WriteElementString("TextKey", m_TextKey)
+        End Sub
 
     End Class
 
