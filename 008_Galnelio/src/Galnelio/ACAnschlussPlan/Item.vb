@@ -55,23 +55,15 @@ Namespace Galnelio.ACAnschlussPlan
                         Case "Kabelmaterial"
                             KabelMaterial = New Kabelmaterial
                             KabelMaterial.ReadXml(reader)
-                            ' Older files hold the material as a TextKey inside Kabelmaterial. A
-                            ' known key replaces the object read above with the shared ALUMINIUM
-                            ' or KUPFER instance, and an unknown key keeps it. The loop runs on to
-                            ' the end tag of Kabelmaterial.
-                            Do
-                                Select Case reader.LocalName
-                                    Case "TextKey"
-                                        Dim MaterialKey As String = reader.ReadElementString
-                                        Select Case MaterialKey
-                                            Case Kabelmaterial.ALUMINIUM.TextKey
-                                                KabelMaterial = Kabelmaterial.ALUMINIUM
-                                            Case Kabelmaterial.KUPFER.TextKey
-                                                KabelMaterial = Kabelmaterial.KUPFER
-                                        End Select
-                                End Select
-                                reader.Read()
-                            Loop While reader.LocalName = "Kabelmaterial" AndAlso reader.NodeType <> Xml.XmlNodeType.EndElement
+                            ' Kabelmaterial.ReadXml reads the whole element with its TextKey. A known
+                            ' key replaces the object read with the shared ALUMINIUM or KUPFER
+                            ' instance, and an unknown key keeps it.
+                            Select Case KabelMaterial.TextKey
+                                Case Kabelmaterial.ALUMINIUM.TextKey
+                                    KabelMaterial = Kabelmaterial.ALUMINIUM
+                                Case Kabelmaterial.KUPFER.TextKey
+                                    KabelMaterial = Kabelmaterial.KUPFER
+                            End Select
                         Case "KabelVerlegeart"
                             KabelVerlegeart = New KabelVerlegeart
                             KabelVerlegeart.ReadXml(reader)
