@@ -4,15 +4,15 @@ Imports System.Xml.Serialization
 Namespace Galnelio.Typ
 
     ''' <summary>
-    ''' Verlegeart eines Kabels (bestimmt die Strombelastbarkeitstabelle). Zwei Instanzen sind
-    ''' gleich, wenn ihr Textschlüssel gleich ist.
+    ''' Ja/Nein-KabelVerlegeart mit Textschlüssel. Zwei Instanzen sind gleich, wenn ihr Textschlüssel
+    ''' gleich ist.
     ''' </summary>
     <DebuggerDisplay("{TextKey}")>
     Public Class KabelVerlegeart
         Implements IXmlSerializable
 
-        Public Shared AUFPUTZIMROHRODERKANAL As New KabelVerlegeart("AUFPUTZIMROHRODERKANAL")
-        Public Shared ERDVERLEGUNG As New KabelVerlegeart("ERDVERLEGUNG")
+        Public Shared AUFPUTZIMROHRODERKANAL As New KabelVerlegeart("KabelVerlegeart_AUFPUTZIMROHRODERKANAL")
+        Public Shared ERDVERLEGUNG As New KabelVerlegeart("KabelVerlegeart_ERDVERLEGUNG")
 
         Private m_TextKey As String
 
@@ -20,7 +20,7 @@ Namespace Galnelio.Typ
             m_TextKey = String.Empty
         End Sub
 
-        Protected Sub New(ByVal p_TextKey As String)
+        Public Sub New(ByVal p_TextKey As String)
             m_TextKey = p_TextKey
         End Sub
 
@@ -32,10 +32,6 @@ Namespace Galnelio.Typ
                 m_TextKey = value
             End Set
         End Property
-
-        Public Shared Function getKabelVerlegearten() As KabelVerlegeart()
-            Return New KabelVerlegeart() {AUFPUTZIMROHRODERKANAL, ERDVERLEGUNG}
-        End Function
 
         Public Function Copy() As KabelVerlegeart
             Return New KabelVerlegeart(m_TextKey)
