@@ -59,7 +59,7 @@ Namespace Galnelio.Kontakt
 
                         Select Case strEndElementName
 
-                            Case "BASE_ELEMENT"
+                            Case "Kontakt"
                                 ' The base part is read by Kontakt from inside this element.
                                 MyBase.ReadXml(reader)
                             Case "KUNDENNUMMER"

@@ -29,8 +29,8 @@ Partial Public Class Standort
 
         ' The indices are computed before the Try, so an exception here reaches the caller
         ' directly.
-        i = Lese_Neigung_index(p_Neigung)
-        x = Lese_Azimut_index(p_Azimut)
+        i = getNeigungIndex(p_Neigung)
+        x = getAzimutIndex(p_Azimut)
 
         Try
 
@@ -76,8 +76,8 @@ Partial Public Class Standort
         Dim x As Integer
         Dim i As Integer
 
-        i = Lese_Neigung_index(p_Neigung)
-        x = Lese_Azimut_index(p_Azimut)
+        i = getNeigungIndex(p_Neigung)
+        x = getAzimutIndex(p_Azimut)
 
         Try
 
@@ -218,9 +218,9 @@ Partial Public Class Standort
                 Case "0002"
                     x = LeseTemperaturTyp0002Ein(p_KlartextFileR)
                 Case "0006"
-                    x = LeseTemperaturTyp0006Ein(p_KlartextFileR)
+                    x = leseMittlereModulTemperaturTyp0006ein(p_KlartextFileR)
                 Case "0004"
-                    x = LeseTemperaturTypx004Ein(p_KlartextFileR)
+                    x = leseMittlereModulTemperaturTyp0004aein(p_KlartextFileR)
             End Select
 
             Return x
@@ -253,7 +253,7 @@ Partial Public Class Standort
                         Case "0002"
                             x = LeseTemperaturTyp0002Ein(StandortReader)
                         Case "0006"
-                            x = LeseTemperaturTyp0006Ein(StandortReader)
+                            x = leseMittlereModulTemperaturTyp0006ein(StandortReader)
                     End Select
 
                     If StandortReader IsNot Nothing Then
@@ -276,8 +276,8 @@ Partial Public Class Standort
 
         Dim Azimut_index As Integer
         Dim Neigung_index As Integer
-        Neigung_index = Lese_Neigung_index(p_Neigung)
-        Azimut_index = Lese_Azimut_index(p_Azimut)
+        Neigung_index = getNeigungIndex(p_Neigung)
+        Azimut_index = getAzimutIndex(p_Azimut)
         ' Slots that are never read stay 0, so a short file still yields a full-length array.
         Dim leseEinstrahlung = New Integer(c_Einstrahlungsklassen) {}
 

@@ -17,7 +17,7 @@ Partial Public Class Standort
     ''' <remarks></remarks>
     Public ReadOnly Property Regelschneelast_Zone As String
         Get
-            Return REN_String(Schneelastzone)
+            Return REN_String(m_Regelschneelast_Zone)
         End Get
     End Property
 
@@ -76,20 +76,20 @@ Partial Public Class Standort
         ' The ratio scales with the local snow load against the mean, with 110 as the floor. For
         ' example, a local load twice the mean gives 80 * 2 = 160, while a local load equal to the
         ' mean gives 80, which is raised to 110.
-        Return Math.Max(110, 80 * Me.Regelschneelast_kN_pro_qm / getMeanRegelschneelast_kN_pro_qm(p_StandorteCrypted, p_PfadStandorte, p_kompletteStandortID, p_Neigung, p_Azimut))
+        Return Math.Max(110, 80 * Me.Regelschneelast_kN_pro_qm / getMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qm_alt(p_StandorteCrypted, p_PfadStandorte, p_kompletteStandortID, p_Neigung, p_Azimut))
     End Function
 
     Private Function getMaxAuslegungsverhaeltnis_prozent(p_StandorteCrypted As Boolean, p_PfadStandorte As String, p_kompletteStandortID As String, p_Neigung As Integer, p_Azimut As Integer) As Single
         ' This is the same scaling with factor 115 and floor 150. A load twice the mean gives 230,
         ' and a load equal to the mean stays at 150.
-        Return Math.Max(150, 115 * Me.Regelschneelast_kN_pro_qm / getMeanRegelschneelast_kN_pro_qm(p_StandorteCrypted, p_PfadStandorte, p_kompletteStandortID, p_Neigung, p_Azimut))
+        Return Math.Max(150, 115 * Me.Regelschneelast_kN_pro_qm / getMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qm_alt(p_StandorteCrypted, p_PfadStandorte, p_kompletteStandortID, p_Neigung, p_Azimut))
     End Function
     Public Function getMinAuslegungsverhaeltnis_prozent(p_KlartextFileR As StreamReader, p_Neigung As Integer, p_Azimut As Integer) As Single
-        Return Math.Max(110, 80 * Me.Regelschneelast_kN_pro_qm / getMeanRegelschneelast_kN_pro_qm(p_KlartextFileR, p_Neigung, p_Azimut))
+        Return Math.Max(110, 80 * Me.Regelschneelast_kN_pro_qm / getMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qm(p_KlartextFileR, p_Neigung, p_Azimut))
     End Function
 
     Public Function getMaxAuslegungsverhaeltnis_prozent(p_KlartextFileR As StreamReader, p_Neigung As Integer, p_Azimut As Integer) As Single
-        Return Math.Max(150, 115 * Me.Regelschneelast_kN_pro_qm / getMeanRegelschneelast_kN_pro_qm(p_KlartextFileR, p_Neigung, p_Azimut))
+        Return Math.Max(150, 115 * Me.Regelschneelast_kN_pro_qm / getMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qm(p_KlartextFileR, p_Neigung, p_Azimut))
     End Function
 
 #End Region

@@ -73,6 +73,263 @@ Namespace Galnelio.Standort
             If Not String.IsNullOrEmpty(wert) Then m_Regelschneelast_kN_pro_qm = System.Xml.XmlConvert.ToSingle(wert)
         End Sub
 
+        ''' <summary>Ein fehlender Text (Nothing) wird zum leeren Text.</summary>
+        Private Shared Function REN_String(ByVal p_Wert As Object) As String
+            If p_Wert Is Nothing Then Return String.Empty
+            Return CStr(p_Wert)
+        End Function
+
+        ''' <summary>
+        ''' Ein gelesenes Feld als Text; mit p_SplitterEntfernen ohne das Trennzeichen ";".
+        ''' Nothing gibt den leeren Text.
+        ''' </summary>
+        Private Shared Function String_Entsplitten(ByVal p_Wert As Object, ByVal p_SplitterEntfernen As Boolean) As String
+            If p_Wert Is Nothing Then Return String.Empty
+            Dim text As String = CStr(p_Wert)
+            If p_SplitterEntfernen Then text = text.Replace(";", "")
+            Return text
+        End Function
+
+        ''' <summary>
+        ''' Das Zeichen, für das in Standortnamen aus Dateinamen "_" steht.
+        ''' </summary>
+        Private NotInheritable Class ClsStandort
+            Public Const StandortKleinerGroesser As String = " "
+        End Class
+
+#Region "Standort aus seiner Datei"
+
+        ''' <summary>
+        ''' Legt den Standort an und liest den Kopf seiner Datei im Ordner p_PfadStandorte (gesucht
+        ''' wie getKlartextStream sucht: nach Name, dann nach ID). Ohne Datei bleiben die Vorgaben
+        ''' des Konstruktors.
+        ''' </summary>
+        Public Sub New(ByVal p_PfadStandorte As String, ByVal p_kompletteStandortID As String)
+            Me.New(p_PfadStandorte)
+            Dim standortID As String = p_kompletteStandortID
+            Dim standortName As String = p_kompletteStandortID
+            Dim stream As StandortStream = getKlartextStream(p_PfadStandorte, standortID, standortName)
+            m_IDKomplett = standortName
+            If stream Is Nothing OrElse stream.Stream Is Nothing Then Return
+            m_filename = stream.Filename
+            Try
+                leseStandortHeader(stream.Stream)
+            Finally
+                stream.Stream.Close()
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Die erste Zeile nennt den Dateityp; der Kopf wird mit dem Leser dieses Typs gelesen.
+        ''' </summary>
+        Private Sub leseStandortHeader(ByVal p_fileR As StreamReader)
+            Dim typ As String = p_fileR.ReadLine()
+            If typ Is Nothing Then Return
+            If typ Like "*0003a*" Then
+                leseStandortHeaderTyp0003aein(p_fileR)
+            ElseIf typ Like "*0004a*" Then
+                leseStandortHeaderTyp0004aein(p_fileR)
+            ElseIf typ Like "*0004*" OrElse typ Like "Jahr:*" Then
+                leseStandortHeaderTyp0004ein(p_fileR)
+            ElseIf typ Like "*0006*" Then
+                leseStandortHeaderTyp0006ein(p_fileR)
+            End If
+        End Sub
+
+#End Region
+
+#Region "Kopfdaten der Standortdatei"
+
+        Private m_Name As String
+        Private m_Land As String
+        Private m_PLZ As String
+        Private m_Ort As String
+        Private m_CAD_X_in_m As Double
+        Private m_CAD_Y_in_m As Double
+        Private m_Albedo As Double
+        Private m_Hoehenkorrektur As Double
+        Private m_Verlustfaktor As Decimal
+        Private m_MitVerschattung As Boolean
+        Private m_AnalyseDay As Date
+        Private m_EndAnalyseDay As Date
+        Private m_AnzahlAnalysejahre As Integer
+        Private m_Ausrichtung_Grad As Integer
+        Private m_Neigung_Grad As Integer
+        Private m_AnzahlWerte As Integer
+        Private m_Erstelldatum As Date
+        Private m_Aenderungsdatum As Date
+        Private m_Nummer As Integer
+
+        Private Sub setName(ByVal p_Wert As String)
+            m_Name = p_Wert
+        End Sub
+        Private Function getName() As String
+            Return m_Name
+        End Function
+        Private Sub setLand(ByVal p_Wert As String)
+            m_Land = p_Wert
+        End Sub
+        Private Function getLand() As String
+            Return m_Land
+        End Function
+        Private Sub setPLZ(ByVal p_Wert As String)
+            m_PLZ = p_Wert
+        End Sub
+        Private Sub setOrt(ByVal p_Wert As String)
+            m_Ort = p_Wert
+        End Sub
+        Private Function getOrt() As String
+            Return m_Ort
+        End Function
+        Private Sub setCAD_X_in_m(ByVal p_Wert As Double)
+            m_CAD_X_in_m = p_Wert
+        End Sub
+        Private Sub setCAD_Y_in_m(ByVal p_Wert As Double)
+            m_CAD_Y_in_m = p_Wert
+        End Sub
+        Private Sub setBreitengrad(ByVal p_Wert As Double)
+            m_GeoBreite_grad = CSng(p_Wert)
+        End Sub
+        Private Sub setLaengengrad(ByVal p_Wert As Double)
+            m_GeoLaenge_grad = CSng(p_Wert)
+        End Sub
+        Private Sub setZeitzone(ByVal p_Wert As Double)
+            m_zeitZone = CInt(p_Wert)
+        End Sub
+        Private Sub setAlbedo(ByVal p_Wert As Double)
+            m_Albedo = p_Wert
+        End Sub
+        Private Sub setHoehenkorrektur(ByVal p_Wert As Double)
+            m_Hoehenkorrektur = p_Wert
+        End Sub
+        ''' <summary>Die Version der Wettersynthese, mit der die Datei erzeugt wurde.</summary>
+        Private Sub setVersion(ByVal p_Wert As Version)
+            m_wetSynVersion = p_Wert
+        End Sub
+        Private Sub setVerlustfaktor(ByVal p_Wert As Decimal)
+            m_Verlustfaktor = p_Wert
+        End Sub
+        Private Sub setMitVerschattung(ByVal p_Wert As Boolean)
+            m_MitVerschattung = p_Wert
+        End Sub
+        Private Sub setAnalyseDay(ByVal p_Wert As Date)
+            m_AnalyseDay = p_Wert
+        End Sub
+        Private Sub setEndAnalyseDay(ByVal p_Wert As Date)
+            m_EndAnalyseDay = p_Wert
+        End Sub
+        Private Sub setAnzahlAnalysejahre(ByVal p_Wert As Integer)
+            m_AnzahlAnalysejahre = p_Wert
+        End Sub
+        Private Sub setAusrichtung_Grad(ByVal p_Wert As Integer)
+            m_Ausrichtung_Grad = p_Wert
+        End Sub
+        Private Sub setNeigung_Grad(ByVal p_Wert As Integer)
+            m_Neigung_Grad = p_Wert
+        End Sub
+        Private Sub setAnzahlWerte(ByVal p_Wert As Integer)
+            m_AnzahlWerte = p_Wert
+        End Sub
+        Private Function getErstellDatum() As Date
+            Return m_Erstelldatum
+        End Function
+        Private Function getAenderungsDatum() As Date
+            Return m_Aenderungsdatum
+        End Function
+        Private Function getNummer() As Integer
+            Return m_Nummer
+        End Function
+        Private Function getMonatswerteEinstrahlung() As Decimal()
+            Return m_eingangsdatenEinstrahlungMonatsmittel_W
+        End Function
+        Private Function getMonatswerteTemperatur() As Decimal()
+            Return m_eingangsdatenTemperaturMonatsmittel_Grad
+        End Function
+
+        ''' <summary>Der Ordner der Standortdateien (zuletzt im Konstruktor gesetzt).</summary>
+        Private Shared Function GetBaseFolderPath() As String
+            Return PfadStandorte
+        End Function
+
+        ''' <summary>
+        ''' Endung der Standortdateien, verschlüsselt oder im Klartext (wie
+        ''' StandortListe.getDateierweiterungDerStandortDateien).
+        ''' </summary>
+        Private Shared Function getFileFilter(ByVal p_cryptedFiles As Boolean) As String
+            Return If(p_cryptedFiles, ".xue1", ".mdb1")
+        End Function
+
+#End Region
+
+#Region "Hilfen der Wetterdaten-Leser"
+
+        Private Const TYPE_STR As String = "Typ0006"
+
+        Private NotInheritable Class c_ZeichenCode
+            Public Const Linienvorschub As String = vbLf
+            Public Const Leerzeichen As String = " "
+        End Class
+
+        ''' <summary>
+        ''' Nothing (oder DBNull) wird bei p_AlsZahl zu 0, sonst bleibt es Nothing; jeder andere
+        ''' Wert bleibt, wie er ist.
+        ''' </summary>
+        Private Shared Function NULLWERTBEHANDELN(ByVal p_Wert As Object, ByVal p_AlsZahl As Boolean) As Object
+            If p_Wert Is Nothing OrElse IsDBNull(p_Wert) Then
+                If p_AlsZahl Then Return 0
+                Return Nothing
+            End If
+            Return p_Wert
+        End Function
+
+        Private Shared Function Ersetzen(ByVal p_Text As String, ByVal p_Alt As String, ByVal p_Neu As String) As String
+            Return Replace(p_Text, p_Alt, p_Neu)
+        End Function
+
+        Private Shared Sub WriteLog(ByVal p_Meldung As String)
+            Console.WriteLine("Standort:" & p_Meldung)
+        End Sub
+
+#End Region
+
+#Region "Hilfen der Einstrahlungsleser (Standort.5.vb)"
+
+        Private NotInheritable Class Konstante
+            Public NotInheritable Class Texte
+                ''' <summary>Die Datenzeilen stehen in Hochkommas, die vor dem Zerlegen fallen.</summary>
+                Public Const Replace_ As String = "'"
+                Public Const fehleraufSeite As String = "Fehler in"
+                Public Const Zeile As String = ", Stelle: "
+                Public Const Nachricht As String = ", Meldung: "
+            End Class
+        End Class
+
+        ''' <summary>Die nächste Zeile der Klartextdatei; am Ende Nothing.</summary>
+        Private Shared Function KlartextReadLine(ByVal p_Reader As Object) As String
+            Return DirectCast(p_Reader, StreamReader).ReadLine()
+        End Function
+
+        Private Shared Sub Standort_oeffnen_Meldung(ByVal p_Text As String)
+            MessageBox.Show(p_Text)
+        End Sub
+
+        ''' <summary>
+        ''' Typ 0002 (berechnete Werte) hat den Aufbau der Messdateien Typ 0003: 12 Kopfzeilen, dann
+        ''' je Einstrahlungsklasse eine Zeile mit 15 Neigungsspalten je Azimutblock.
+        ''' </summary>
+        Private Shared Function LeseEinstrahlungTyp0002ein(ByVal p_Reader As StreamReader, ByVal p_Neigung As Integer, ByVal p_Azimut As Integer) As Integer()
+            Return leseEinstrahlungTyp0003ein(p_Reader, p_Neigung, p_Azimut)
+        End Function
+
+        ''' <summary>
+        ''' Typ 0002 trägt die mittlere Modultemperatur wie Typ 0004: 12 Kopfzeilen, Spalte 165.
+        ''' </summary>
+        Private Shared Function LeseTemperaturTyp0002Ein(ByVal p_Reader As StreamReader) As Decimal()
+            Return leseMittlereModulTemperaturTyp0004ein(p_Reader)
+        End Function
+
+#End Region
+
 #Region "Hilfen zum Lesen der Klartext-Wetterdateien"
 
         ''' <summary>Stellen beim Protokollieren eines Lesefehlers.</summary>

@@ -18,19 +18,19 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
         Try
             ' Any failure in this block skips every remaining field, and those fields keep their
             ' earlier values.
-            liesIds(p_fileR, AddressOf parseStringTyp0003, True)
-            temp = CStr(parseZeile(p_fileR.ReadLine, False))
+            leseIDSKontinentLandRegionUndOrt(p_fileR, AddressOf parseStringTyp0003, True)
+            temp = CStr(parseString(p_fileR.ReadLine, False))
             setCAD_X_in_m(CDbl(temp.Split(";"c)(0)))
             setCAD_Y_in_m(CDbl(temp.Split(";"c)(1)))
-            Me.m_Regelschneelast_Zone = CStr(parseZeile(p_fileR.ReadLine, True))
-            Me.m_Windlast_Zone = CStr(parseZeile(p_fileR.ReadLine, True))
+            Me.m_Regelschneelast_Zone = CStr(parseString(p_fileR.ReadLine, True))
+            Me.m_Windlast_Zone = CStr(parseString(p_fileR.ReadLine, True))
 
             'Die Höhe in Metern aus der Höheninformation auslesen
-            Me.m_Hoehe_NN_m = CInt(parseZeile(p_fileR.ReadLine, True))
-            setBreitengrad(CDbl(parseZeile(p_fileR.ReadLine, True)))
-            setLaengengrad(CDbl(parseZeile(p_fileR.ReadLine, True)))
-            setZeitzone(CDbl(parseZeile(p_fileR.ReadLine, True)))
-            setAlbedo(CDbl(parseZeile(p_fileR.ReadLine, True)))
+            Me.m_Hoehe_NN_m = CInt(parseString(p_fileR.ReadLine, True))
+            setBreitengrad(CDbl(parseString(p_fileR.ReadLine, True)))
+            setLaengengrad(CDbl(parseString(p_fileR.ReadLine, True)))
+            setZeitzone(CDbl(parseString(p_fileR.ReadLine, True)))
+            setAlbedo(CDbl(parseString(p_fileR.ReadLine, True)))
         Catch ex As Exception
             MessageBox.Show("leseStandortHeaderTyp0003aein; " & ex.ToString & ";" & ex.Message)        'Exception wird hier gecatcht, weil sich sonst das File-lesen aufhängt.
         End Try
@@ -39,10 +39,10 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
     Public Sub leseStandortHeaderTyp0006ein(ByVal p_fileR As System.IO.StreamReader)
         Dim trennzeichen As String = ";"
         Try
-            setVersion(New System.Version(CStr(parseZeileTyp0006(p_fileR.ReadLine, True))))
+            setVersion(New System.Version(CStr(parseStringTyp0006(p_fileR.ReadLine, True))))
         Catch ex As Exception
         End Try
-        liesIds(p_fileR, AddressOf parseStringTyp0006, True)
+        leseIDSKontinentLandRegionUndOrt(p_fileR, AddressOf parseStringTyp0006, True)
 
         Try
             Dim cadZeile As String = p_fileR.ReadLine
@@ -54,12 +54,12 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
         End Try
 
         ' These reads have no Try, so a bad value ends the whole read with an exception.
-        Me.m_Regelschneelast_Zone = CStr(parseZeileTyp0006(p_fileR.ReadLine, True))
-        Me.m_Windlast_Zone = CStr(parseZeileTyp0006(p_fileR.ReadLine, True))
-        setVerlustfaktor(CDec(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setMitVerschattung(CBool(parseZeileTyp0006(p_fileR.ReadLine, True)))
+        Me.m_Regelschneelast_Zone = CStr(parseStringTyp0006(p_fileR.ReadLine, True))
+        Me.m_Windlast_Zone = CStr(parseStringTyp0006(p_fileR.ReadLine, True))
+        setVerlustfaktor(CDec(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setMitVerschattung(CBool(parseStringTyp0006(p_fileR.ReadLine, True)))
 
-        Dim temp As String = CStr(parseZeileTyp0006(p_fileR.ReadLine, True))
+        Dim temp As String = CStr(parseStringTyp0006(p_fileR.ReadLine, True))
         Try
             ' The line is expected as yyyyMMdd: four digits for the year, then two for the month
             ' and two for the day. If it is shorter or not a valid date, the previous analysis day
@@ -68,10 +68,10 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
             setAnalyseDay(Day)
         Catch ex As Exception
         End Try
-        setAnzahlAnalysejahre(CInt(parseZeileTyp0006(p_fileR.ReadLine, True)))
+        setAnzahlAnalysejahre(CInt(parseStringTyp0006(p_fileR.ReadLine, True)))
         Try
             ' Only a year is stored, so the end of the analysis becomes 1 January of that year.
-            setEndAnalyseDay(New Date(CInt(parseZeileTyp0006(p_fileR.ReadLine, True)), 1, 1))
+            setEndAnalyseDay(New Date(CInt(parseStringTyp0006(p_fileR.ReadLine, True)), 1, 1))
         Catch ex As Exception
         End Try
 
@@ -123,35 +123,35 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
 
         ' The values from here to the end have no Try, so any parse failure propagates out of this
         ' method.
-        setAusrichtung_Grad(CInt(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setNeigung_Grad(CInt(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setAnzahlWerte(CInt(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        Me.m_Hoehe_NN_m = CInt(parseZeileTyp0006(p_fileR.ReadLine, True))
-        setBreitengrad(CDbl(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setLaengengrad(CDbl(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setZeitzone(CDbl(parseZeileTyp0006(p_fileR.ReadLine, True)))
-        setAlbedo(CDbl(parseZeileTyp0006(p_fileR.ReadLine, True)))
+        setAusrichtung_Grad(CInt(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setNeigung_Grad(CInt(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setAnzahlWerte(CInt(parseStringTyp0006(p_fileR.ReadLine, True)))
+        Me.m_Hoehe_NN_m = CInt(parseStringTyp0006(p_fileR.ReadLine, True))
+        setBreitengrad(CDbl(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setLaengengrad(CDbl(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setZeitzone(CDbl(parseStringTyp0006(p_fileR.ReadLine, True)))
+        setAlbedo(CDbl(parseStringTyp0006(p_fileR.ReadLine, True)))
     End Sub
 
     Private Sub leseStandortHeaderTyp0004aein(ByVal p_fileR As System.IO.StreamReader)
         Dim temp As String
         Try
-            setName(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setLand(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setPLZ(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setOrt(parseZeileTyp0004(p_fileR.ReadLine, True))
-            temp = CStr(parseZeileTyp0004(p_fileR.ReadLine, False))
+            setName(parseStringTyp0004(p_fileR.ReadLine, True))
+            setLand(parseStringTyp0004(p_fileR.ReadLine, True))
+            setPLZ(parseStringTyp0004(p_fileR.ReadLine, True))
+            setOrt(parseStringTyp0004(p_fileR.ReadLine, True))
+            temp = CStr(parseStringTyp0004(p_fileR.ReadLine, False))
             setCAD_X_in_m(CDbl(temp.Split(";"c)(0)))
             setCAD_Y_in_m(CDbl(temp.Split(";"c)(1)))
             ' In this format the snow and wind zones take the place of the height correction read
             ' by leseStandortHeaderTyp0004ein.
-            Me.m_Regelschneelast_Zone = CStr(parseZeile(p_fileR.ReadLine, True))
-            Me.m_Windlast_Zone = CStr(parseZeile(p_fileR.ReadLine, True))
-            m_Hoehe_NN_m = CInt(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setBreitengrad(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setLaengengrad(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setZeitzone(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setAlbedo(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
+            Me.m_Regelschneelast_Zone = CStr(parseString(p_fileR.ReadLine, True))
+            Me.m_Windlast_Zone = CStr(parseString(p_fileR.ReadLine, True))
+            m_Hoehe_NN_m = CInt(parseStringTyp0004(p_fileR.ReadLine, True))
+            setBreitengrad(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setLaengengrad(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setZeitzone(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setAlbedo(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
         Catch ex As Exception
             MessageBox.Show("leseStandortHeaderTyp0004aein; " & ex.ToString & ";" & ex.Message)        'Exception wird hier gecatcht, weil sich sonst das File-lesen aufhängt.
         End Try
@@ -160,20 +160,20 @@ Partial Public Class Standort : Implements System.Xml.Serialization.IXmlSerializ
     Private Sub leseStandortHeaderTyp0004ein(ByVal p_fileR As System.IO.StreamReader)
         Dim temp As String
         Try
-            setName(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setLand(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setPLZ(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setOrt(parseZeileTyp0004(p_fileR.ReadLine, True))
+            setName(parseStringTyp0004(p_fileR.ReadLine, True))
+            setLand(parseStringTyp0004(p_fileR.ReadLine, True))
+            setPLZ(parseStringTyp0004(p_fileR.ReadLine, True))
+            setOrt(parseStringTyp0004(p_fileR.ReadLine, True))
             ' X and Y share one line split on ";": X is the first field and Y the second.
-            temp = CStr(parseZeileTyp0004(p_fileR.ReadLine, False))
+            temp = CStr(parseStringTyp0004(p_fileR.ReadLine, False))
             setCAD_X_in_m(CDbl(temp.Split(";"c)(0)))
             setCAD_Y_in_m(CDbl(temp.Split(";"c)(1)))
-            setHoehenkorrektur(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            m_Hoehe_NN_m = CInt(parseZeileTyp0004(p_fileR.ReadLine, True))
-            setBreitengrad(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setLaengengrad(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setZeitzone(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
-            setAlbedo(CDbl(parseZeileTyp0004(p_fileR.ReadLine, True)))
+            setHoehenkorrektur(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            m_Hoehe_NN_m = CInt(parseStringTyp0004(p_fileR.ReadLine, True))
+            setBreitengrad(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setLaengengrad(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setZeitzone(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
+            setAlbedo(CDbl(parseStringTyp0004(p_fileR.ReadLine, True)))
         Catch ex As Exception
             MessageBox.Show("leseStandortHeaderTyp0004ein; " & ex.ToString & ";" & ex.Message)        'Exception wird hier gecatcht, weil sich sonst das File-lesen aufhängt.
         End Try

@@ -1,11 +1,26 @@
 Namespace PVscout.Sprache
 
     ''' <summary>
-    ''' Die Sprachtexte unter dem Namen, mit dem die Dateien des Programms sie rufen; die Texte
-    ''' selbst hält Galnelio.Sprache.Sprache.
+    ''' Texte des Hauptprogramms: dieselben Texte wie Galnelio.Sprache.Sprache.
     ''' </summary>
-    Public Class Sprache
-        Inherits Galnelio.Sprache.Sprache
+    Public NotInheritable Class Sprache
+
+        Private Sub New()
+        End Sub
+
+        Public Shared Function getText(ByVal p_TextKey As String) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+        End Function
+
+        Public Shared Function getText(ByVal p_TextNr As Integer) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+        End Function
+
+        ''' <summary>Verborgener Text: entschlüsselt nichts, gibt die Nummer als Text zurück.</summary>
+        Public Shared Function U8IPZoo1I(ByVal p_Nr As Integer) As String
+            Return p_Nr.ToString()
+        End Function
+
     End Class
 
 End Namespace

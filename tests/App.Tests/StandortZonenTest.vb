@@ -1,0 +1,43 @@
+Imports Galnelio.Standort
+Imports Galnelio.Standort.Typ
+Imports Xunit
+
+''' <summary>
+''' Die Zonen eines Standorts nach den Regeln seines Landes (Standort.getSchneelastZone_Zone).
+''' </summary>
+Public Class StandortZonenTest
+
+    Private Shared Function neuerStandort(ByVal p_Land As String, ByVal p_Breite As Single) As Standort
+        Dim standort As New Standort(String.Empty)
+        standort.IDKontinent = "EU"
+        standort.IDLand = p_Land
+        standort.GeoBreite_grad = p_Breite
+        Return standort
+    End Function
+
+    ''' <summary>
+    ''' Derselbe Schlüssel (Breite bis 0,75 gibt Zone 1) ist in Deutschland Zone 1 und in
+    ''' Österreich Zone IIa; der Schlüssel 4 (über 1,25) kennt Deutschland nicht, Österreich gibt
+    ''' Zone IV.
+    ''' </summary>
+    <Fact>
+    Public Sub Schneelastzone_DeutschlandUndOesterreich()
+        Assert.Same(Schneelastzone.SLZ_DE_1, neuerStandort("DE000", 0.5F).getSchneelastZone_Zone())
+        Assert.Same(Schneelastzone.SLZ_AT_2A, neuerStandort("AT000", 0.5F).getSchneelastZone_Zone())
+
+        Assert.Same(Schneelastzone.SLZ_DE_UNBEKANNT, neuerStandort("DE000", 1.4F).getSchneelastZone_Zone())
+        Assert.Same(Schneelastzone.SLZ_AT_4, neuerStandort("AT000", 1.4F).getSchneelastZone_Zone())
+    End Sub
+
+    ''' <summary>
+    ''' Ein Land ohne eigene Regeln bekommt keine der Zonen der Länder, sondern eine leere Zone
+    ''' mit Wert -1.
+    ''' </summary>
+    <Fact>
+    Public Sub Schneelastzone_LandOhneRegeln()
+        Dim zone As Schneelastzone = neuerStandort("DK000", 0.5F).getSchneelastZone_Zone()
+        Assert.Equal(-1, zone.getValue())
+        Assert.Equal(String.Empty, zone.getTextKey())
+    End Sub
+
+End Class
