@@ -114,6 +114,10 @@ Namespace Galnelio.Standort
             m_filename = stream.Filename
             Try
                 leseStandortHeader(stream.Stream)
+            Catch ex As Exception
+                ' Ein Kopf, der nicht zum Dateinamen passt oder nicht zu lesen ist, bricht das Lesen
+                ' ab; der Standort behält, was bis dahin gelesen war.
+                Console.WriteLine("Standort " & p_kompletteStandortID & ": " & ex.Message)
             Finally
                 stream.Stream.Close()
             End Try
