@@ -40,4 +40,40 @@ Public Class StandortZonenTest
         Assert.Equal(String.Empty, zone.getTextKey())
     End Sub
 
+    ''' <summary>
+    ''' Der Standort, wie das Projekt ihn schreibt und liest (Element "Standort" mit den Zonen als
+    ''' Attributen und dem Lieferanten als Kind): Zonen, Typ und Lieferant kommen zurück.
+    ''' </summary>
+    <Fact>
+    Public Sub Standort_ImProjektGespeichertUndGelesen()
+        Dim xml As String = "<Standort IDOrt=""EUDE0000000000"" Typ=""Stadt"" Schneelastzone=""2"" Windlastzone=""3"" IDKomplett=""Freiburg"">" &
+                            "<Lieferant><textKey>Lieferant.DWD</textKey><Key>DWD</Key></Lieferant></Standort>"
+        Dim gelesen As New Standort(String.Empty)
+        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(xml))
+            reader.MoveToContent()
+            gelesen.ReadXml(reader)
+        End Using
+
+        Assert.Equal("2", gelesen.Regelschneelast_Zone)
+        Assert.Equal("3", gelesen.Windlast_Zone)
+        Assert.Equal("Stadt", gelesen.Type)
+        Assert.Equal("DWD", gelesen.Lieferant.getKey())
+
+        Dim text As New System.Text.StringBuilder()
+        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text, New System.Xml.XmlWriterSettings With {.OmitXmlDeclaration = True})
+            writer.WriteStartElement("Standort")
+            gelesen.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Dim wieder As New Standort(String.Empty)
+        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(text.ToString()))
+            reader.MoveToContent()
+            wieder.ReadXml(reader)
+        End Using
+        Assert.Equal("2", wieder.Regelschneelast_Zone)
+        Assert.Equal("3", wieder.Windlast_Zone)
+        Assert.Equal("Freiburg", wieder.IDKomplett)
+        Assert.Equal("DWD", wieder.Lieferant.getKey())
+    End Sub
+
 End Class
