@@ -9,8 +9,8 @@ Public Class RegisterkartenTest
         Using frm As New Form()
             Dim panDummyTop As New Panel()
             Dim karten As New Registerkarten() With {.ParentPanel = panDummyTop, .Width = 400, .Height = 30}
-            Dim schnee As New PictureBox() With {.Name = "pSchneelastzonenKarte"}
-            Dim wind As New PictureBox() With {.Name = "pWindlastzonenKarte"}
+            Dim schnee As New System.Windows.Forms.PictureBox() With {.Name = "pSchneelastzonenKarte"}
+            Dim wind As New System.Windows.Forms.PictureBox() With {.Name = "pWindlastzonenKarte"}
             frm.Controls.AddRange(New Control() {panDummyTop, karten, schnee, wind})
             karten.addRegisterkarte("Schneelast", "pSchneelastzonenKarte")
             karten.addRegisterkarte("Windlast", "pWindlastzonenKarte")
