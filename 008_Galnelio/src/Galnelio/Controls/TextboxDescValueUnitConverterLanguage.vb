@@ -212,7 +212,7 @@ Public Class TextboxDescValueUnitConverterLanguage
         End Set
     End Property
     Private m_Unit As UnitConverterCollection.UnitConverterEnum
-    Private m_UnitConverter As Galnelio.Typ.UnitConverter.UnitConverter
+    Private m_UnitConverter As Galnelio.Controls.UnitConverter
 
 #Region "funktionen fuer Unitconverter"
     ''' <summary>
@@ -253,7 +253,7 @@ Public Class TextboxDescValueUnitConverterLanguage
     ''' </summary>
     ''' <param name="p_ZielEinheitensystem">Das Einheitensystem, welches als Grundlage des DisplayUnits dienen soll.</param>
     ''' <remarks></remarks>
-    Public Sub SetDisplayUnitToChosenSystem(ByVal p_ZielEinheitensystem As Einheitensystem)
+    Public Sub SetDisplayUnitToChosenSystem(ByVal p_ZielEinheitensystem As Einheitensystem) Implements IUnitConvertable.SetDisplayUnitToChosenSystem
         Dim DisplayUnit As Unit
 
         DisplayUnit = EinheitenSystem.getGleichwertigeEinheitImZielEinheitensystem(getDisplayUnit(), p_ZielEinheitensystem)

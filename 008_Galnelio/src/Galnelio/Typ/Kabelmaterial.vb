@@ -33,6 +33,18 @@ Namespace Galnelio.Typ
             End Set
         End Property
 
+        ''' <summary>
+        ''' Elektrische Leitfähigkeit des Leitermaterials bei 20 °C in m/(Ohm·mm²): Kupfer 56,
+        ''' Aluminium 35, ein unbekanntes Material 0.
+        ''' </summary>
+        Public ReadOnly Property Kappa_m_pro_ohm_qmm() As Decimal
+            Get
+                If m_TextKey = KUPFER.m_TextKey Then Return 56D
+                If m_TextKey = ALUMINIUM.m_TextKey Then Return 35D
+                Return 0D
+            End Get
+        End Property
+
         Public Function Copy() As Kabelmaterial
             Return New Kabelmaterial(m_TextKey)
         End Function
