@@ -295,9 +295,9 @@ Partial Module ModPVscout
 
 		'Erzeuge neue ApplicationSettings
 		g_SettingsApplication = New Galnelio.Settings
-		g_SettingsApplication.Upgrade()
-		g_SettingsApplication.Reload()
-		g_SettingsApplication.Save()
+		g_SettingsApplication.SetDefaultValues()
+		g_SettingsApplication.ReadSettings()
+		g_SettingsApplication.SaveSettings()
 
 		If g_FarbeinstellungenDachzeichnung Is Nothing Then
 			'Erzeuge ein neues Farbeinstellungsobjekt
@@ -326,7 +326,7 @@ Partial Module ModPVscout
 			' once. The filter file is written before the settings are saved.
 			g_SettingsApplication.lstFilterModule = Nothing
 			writeListeFilterModule(oZuordnungsliste)
-			g_SettingsApplication.Save()
+			g_SettingsApplication.SaveSettings()
 		End If
 
 		' Always True, including when no filter list is set.

@@ -52,6 +52,7 @@ Partial Public Module ModPVscout
 
         AddHandler g_dlgSplash.LicenseNotValid, AddressOf dlgSplash_LicenseNotValid
         AddHandler g_dlgSplash.NetworkdrivesNotFound, AddressOf dlgSplash_NetworkdrivesNotFound
+        AddHandler g_dlgSplash.LicenseChanged, AddressOf dlgSplash_LicenseChanged
 
         g_dlgSplash.Show()
         g_dlgSplash.BringToFront()

@@ -23,6 +23,7 @@ Public Class FrmSplash
 
     Public Event LicenseNotValid(ByVal p_sender As Object, ByVal p_e As EventArgs, ByVal p_exLizenz As Galnelio.Lizenz.Exception)
     Public Event NetworkdrivesNotFound(ByVal p_sender As Object, ByVal p_e As EventArgs, ByVal p_Drive As String)
+    Public Event LicenseChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
 
 #End Region
 
@@ -717,6 +718,7 @@ Public Class FrmSplash
                                                                    AddressOf ModPVscout.getWebProxy)
 
                 If p_SoftwareLevel <> ModMelvaToLizenz.getLicense.SoftwareLevel Then
+                    RaiseEvent LicenseChanged(Me, New EventArgs)
                     FrmMsgBox_temp = New FrmMsgBox(g_dlgMain, getText("Software wurde nach 30 Tagen nicht aktivert Heraktivieren."), MsgBoxStyle.Information, getText("Testversion"))
                     FrmMsgBox_temp.Icon = getApplicationIcon()
                     FrmMsgBox_temp.ShowDialog()
