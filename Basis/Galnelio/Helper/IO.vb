@@ -22,6 +22,13 @@ Namespace Galnelio.Helper
         End Function
 
         ''' <summary>
+        ''' Setzt die Pfadteile (wie CombinePath) und den Dateinamen zu einem Dateipfad zusammen.
+        ''' </summary>
+        Public Function CombinePathAndFileName(ByVal p_Teile As String(), ByVal p_Dateiname As String) As String
+            Return System.IO.Path.Combine(CombinePath(p_Teile), p_Dateiname)
+        End Function
+
+        ''' <summary>
         ''' Ob der Ordner besteht; mit p_Anlegen wird ein fehlender Ordner angelegt.
         ''' </summary>
         Public Function existsDirectory(ByVal p_Pfad As String, ByVal p_Anlegen As Boolean) As Boolean
