@@ -26,10 +26,10 @@ Partial Class RoofElemente
         Dim m_parentSize As Size
 
         'm_X_Width = width der Kontrolle Roof nach der Größen-Resize-Änderung
-        m_X_Width = (position.X - RoofpointSize / 2.0F - m_OffsetXTemp_cm) / ByCMtoPixel - Me.Origin_cm.X
+        m_X_Width = (position.X - RoofpointSize / 2.0F - m_OffsetXTemp_cm) / ScaleFactor - Me.Origin_cm.X
 
         'm_Y_Height = height der Kontrolle Roof nach der Größen-Resize-Änderung
-        m_Y_Height = Me.Origin_cm.Y - (position.Y - RoofpointSize / 2.0F - m_OffsetYTemp_cm) / ByCMtoPixel
+        m_Y_Height = Me.Origin_cm.Y - (position.Y - RoofpointSize / 2.0F - m_OffsetYTemp_cm) / ScaleFactor
 
         ' A negative width means the corner was dragged left of the origin. The roof grows by the
         ' overshoot beyond the previous one. Example: width 500, X -10, old 0 gives 510 and old
@@ -54,7 +54,7 @@ Partial Class RoofElemente
             m_minusY = CInt(m_parentSize.Height - m_Y_Height + m_MinnusYOld)
 
             'Bei Größen-Veränderung soll der Shift gesetzt werden
-            m_OffsetYTemp_cm = CInt(m_OffsetYTemp_cm + (m_Y_Height + m_MinnusYOld) * ByCMtoPixel)
+            m_OffsetYTemp_cm = CInt(m_OffsetYTemp_cm + (m_Y_Height + m_MinnusYOld) * ScaleFactor)
             m_MinnusYOld = CInt(m_Y_Height)
         Else
             If m_Y_Height > parentRoof.Size.Height Then
@@ -128,7 +128,7 @@ Partial Class RoofElemente
             Next
 
             ' With points present and none selected, the last roofpoint becomes the selected one.
-            If SelectedRoofpointIndex = -1 Then
+            If m_SelectedRoofpointID = -1 Then
                 SelectRoofpoint(m_RoofpointsControls.Count - 1, True)
             End If
         End If

@@ -91,8 +91,8 @@ Partial Public Class RoofElemente
             ' GetModulsize is in mm (it is also stored as sizeInMM). Dividing by 10 and
             ' multiplying by Zoomfaktor gives the pixel size, e.g. 1650 mm at zoom 0.5 → 82 px.
             pvModule = New Controls.PVModul(Me, _
-                                            New Size(CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Width / 10 * Zoomfaktor), _
-                                                     CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Height / 10 * Zoomfaktor)), _
+                                            New Size(CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Width / 10 * ScaleFactor), _
+                                                     CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Height / 10 * ScaleFactor)), _
                                             New Controls.PVModul.delegateAddModulNachReferenzModul(AddressOf AddModulNachReferenzModul), _
                                             pvModulticket.IstHochkant, -1, -1, -1, Nothing, -1, m_ModulHoeheZ_m, 0, 0)
 
@@ -113,7 +113,7 @@ Partial Public Class RoofElemente
 
             '--------------------------------------------------------------------------------------------------------
 
-            pvModule.Location = New Point(CInt(x_cm / 10 * Zoomfaktor + m_OffsetXTemp_cm + OffsetPixel / 2), CInt(y_cm / 10 * Zoomfaktor + m_OffsetYTemp_cm + OffsetPixel / 2))
+            pvModule.Location = New Point(CInt(x_cm / 10 * ScaleFactor + m_OffsetXTemp_cm + OffsetPixel / 2), CInt(y_cm / 10 * ScaleFactor + m_OffsetYTemp_cm + OffsetPixel / 2))
 
             pvModule.sizeInMM = parentRoof.GetModulsize(pvModulticket.IstHochkant)
 

@@ -91,7 +91,7 @@ Partial Public Class RoofElemente
             For Each tempStoerobjekt As Data.Dachobjekt In tempListeStoerObjekte
                 Try
                     ' A failed removal is swallowed, so the remaining objects are still processed.
-                    If parentRoof.DatenDachzeichnung.ListeDachobjekte.Contains(tempStoerobjekt) Then parentRoof.DatenDachzeichnung.ListeDachobjekte.Remove(tempStoerobjekt)
+                    If parentRoof.DatenZeichnung.ListeDachobjekte.Contains(tempStoerobjekt) Then parentRoof.DatenZeichnung.ListeDachobjekte.Remove(tempStoerobjekt)
                 Catch ex As Exception
                 End Try
             Next

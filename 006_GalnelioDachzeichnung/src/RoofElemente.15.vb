@@ -58,14 +58,14 @@ Partial Public Class RoofElemente
             If RafterpointXMLDaten.IdHorizontal <= -1 Then
 
                 If RafterpointXMLDaten.IdVertikal <= -1 Then
-                    m_Rafterpoints.Add(New RafterPoint(New PointF(CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.Zeichenmassstab, Me, -1, 10))
+                    m_Rafterpoints.Add(New RafterPoint(New PointF(CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.ScaleFactor, Me, -1, 10))
                 Else
-                    m_Rafterpoints.Add(New RafterPoint(New PointF(CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), 0), Me.Zeichenmassstab, Me, RafterpointXMLDaten.IdVertikal, CInt(Me.BefestigungsBreite)))
+                    m_Rafterpoints.Add(New RafterPoint(New PointF(CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), 0), Me.ScaleFactor, Me, RafterpointXMLDaten.IdVertikal, CInt(Me.BefestigungsBreite)))
                 End If
 
             Else
 
-                m_Rafterpoints.Add(New RafterPoint(New PointF(0, Me.Origin_cm.Y - CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.Zeichenmassstab, Me, RafterpointXMLDaten.IdHorizontal, CInt(Me.BefestigungsBreite)))
+                m_Rafterpoints.Add(New RafterPoint(New PointF(0, Me.Origin_cm.Y - CSng(RafterpointXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.ScaleFactor, Me, RafterpointXMLDaten.IdHorizontal, CInt(Me.BefestigungsBreite)))
 
             End If
             Me.m_Rafterpoints(Me.m_Rafterpoints.Count - 1).SetiId(tmpId)
@@ -82,7 +82,7 @@ Partial Public Class RoofElemente
         Me.ListeBuegel = New List(Of Buegel)
         For Each BuegelXMLDaten As Data.Buegel In p_DatenDachzeichnung.Buegel
             i = BuegelXMLDaten.GetiId
-            Me.ListeBuegel.Add(New Buegel(New PointF(CSng(BuegelXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(BuegelXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.Zeichenmassstab, Me, BuegelXMLDaten.Richtung, BuegelXMLDaten.Type))
+            Me.ListeBuegel.Add(New Buegel(New PointF(CSng(BuegelXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(BuegelXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.ScaleFactor, Me, BuegelXMLDaten.Richtung, BuegelXMLDaten.Type))
             Me.ListeBuegel(Me.ListeBuegel.Count - 1).SetiId(i)
         Next
 
@@ -94,7 +94,7 @@ Partial Public Class RoofElemente
         ListeVerblechungen = New List(Of Verblechung)
         For Each VerblechungXMLDaten As Data.Verblechung In p_DatenDachzeichnung.Verblechung
             i = VerblechungXMLDaten.GetiId
-            Me.ListeVerblechungen.Add(New Verblechung(New PointF(CSng(VerblechungXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(VerblechungXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.Zeichenmassstab, Me, VerblechungXMLDaten.breitenfaktor, VerblechungXMLDaten.laengenfaktor, VerblechungXMLDaten.ModulIDs))
+            Me.ListeVerblechungen.Add(New Verblechung(New PointF(CSng(VerblechungXMLDaten.ListeEckpunkteVonLinksUnten_m(0).X * 100), Me.Origin_cm.Y - CSng(VerblechungXMLDaten.ListeEckpunkteVonLinksUnten_m(0).Y * 100)), Me.ScaleFactor, Me, VerblechungXMLDaten.breitenfaktor, VerblechungXMLDaten.laengenfaktor, VerblechungXMLDaten.ModulIDs))
             Me.ListeVerblechungen(Me.ListeVerblechungen.Count - 1).SetiId(i)
         Next
 
@@ -224,7 +224,7 @@ Partial Public Class RoofElemente
 
                 ' The result goes to the RoofElemente held by parentRoof.userControl. The cast
                 ' throws if that control is of another type.
-                CType(parentRoof.userControl, RoofElemente).listeKabel = dummyList
+                CType(parentRoof.RoofElemente1, RoofElemente).listeKabel = dummyList
 
             Else
 

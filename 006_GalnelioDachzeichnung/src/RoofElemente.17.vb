@@ -32,7 +32,7 @@ Partial Public Class RoofElemente
         If AreRoofpointsClosed(Nothing) Then
             ' geschlossene Dachfläche
             roofPath = New System.Drawing.Drawing2D.GraphicsPath
-            roofPath.AddPolygon(Me.RoofPoints)
+            roofPath.AddPolygon(Me.m_Points)
             roofRegion = New Region(roofPath)
 
             ' getting the width and the height
@@ -94,9 +94,9 @@ Partial Public Class RoofElemente
                 ' Scaling or shifting keeps the selected marker; otherwise the next one is
                 ' selected.
                 If ByScale Or ByShift Then
-                    selectIndex = SelectedRoofpoint
+                    selectIndex = m_SelectedRoofpointID
                 Else
-                    selectIndex = SelectedRoofpoint + 1
+                    selectIndex = m_SelectedRoofpointID + 1
                 End If
             Else
                 ' The first pass after closing marks the roof valid, forces a reset for a new roof
@@ -105,7 +105,7 @@ Partial Public Class RoofElemente
                     reset = True
                 End If
                 roofValid = True
-                selectIndex = Me.RoofPoints.Length - 1
+                selectIndex = Me.m_Points.Length - 1
             End If
 
             ' Scaling passes False. A reset or a marker count that differs from the point count
@@ -114,7 +114,7 @@ Partial Public Class RoofElemente
                 SetRoofpoints(False)
             ElseIf reset Then
                 SetRoofpoints(True)
-            ElseIf Me.RoofPoints.Length = m_RoofpointsControls.Count Then
+            ElseIf Me.m_Points.Length = m_RoofpointsControls.Count Then
                 SetRoofpoints(Not RoofpointsSet)
             Else
                 SetRoofpoints(True)
@@ -260,7 +260,7 @@ Partial Public Class RoofElemente
                 SetRoofpoints(False)
             ElseIf reset Then
                 SetRoofpoints(True)
-            ElseIf Me.RoofPoints.Length = m_RoofpointsControls.Count Then
+            ElseIf Me.m_Points.Length = m_RoofpointsControls.Count Then
                 SetRoofpoints(Not RoofpointsSet)
             Else
                 SetRoofpoints(True)
@@ -271,7 +271,7 @@ Partial Public Class RoofElemente
             roofValid = False
 
             If ByScale Or ByShift Then
-                SelectRoofpoint(SelectedRoofpoint, False)
+                SelectRoofpoint(m_SelectedRoofpointID, False)
             Else
                 SelectRoofpoint(m_Points.Length - 1, False)
             End If

@@ -37,7 +37,7 @@ Partial Public Class RoofElemente
 
     Public Function GetFactor() As Single
         ' The font scale is divided by the parent's pixel scale.
-        Return m_ScaleFactor / parentRoof.Faktor_Pixel_Scale
+        Return m_ScaleFactor / parentRoof.ScaleFactor
     End Function
 
     ''' <summary>
@@ -56,8 +56,8 @@ Partial Public Class RoofElemente
     ''' <param name="pt"></param>
     Public Sub MoveCoordinateTo(pt As Point)
         'Berechnung der oberen linken Ecke
-        Dim punkt As New Point(CInt((pt.X - Me.Width / 2.0F - parentRoof.Origin_X) / Me.Faktor_Pixel_Scale),
-                               CInt((pt.Y - Me.Width / 2.0F - Me.Origin_Y) / Me.Faktor_Pixel_Scale))
+        Dim punkt As New Point(CInt((pt.X - Me.Width / 2.0F - parentRoof.Origin_X) / Me.ScaleFactor),
+                               CInt((pt.Y - Me.Width / 2.0F - Me.Origin_Y) / Me.ScaleFactor))
 
 
         ' Origin_cm is set before Invalidate and DrawCoordinate so that both redraws show the new

@@ -141,7 +141,7 @@ Partial Public Class RoofElemente
 			' becomes a fraction, e.g. 150 gives 1.5.
 			If Me.istHintergrundbildGeladen Then
 				datenDachzeichnung.DachmodulMasstab = Me.DachmodulMasstabProzent / 100.0F
-				datenDachzeichnung.ZoomFaktor = Me.ZoomProzent / 100.0F
+				datenDachzeichnung.ZoomFaktor = Me.ScaleFactor / 100.0F
 				datenDachzeichnung.HintergrundbildZoomFaktor = Me.HintergrundbildZoomProzent / 100.0F
 				datenDachzeichnung.HintergrundbildTransparenz = Me.HintergrundbildTransparenzProzent / 100.0F
 			End If

@@ -110,13 +110,13 @@ Partial Public Class RoofElemente
             Case HotKeys.MoveRight
                 If Me.DachModus = enumDachModus.GestellsystemEbene Then
                     ' A negative index means no roof point is selected.
-                    If Me.SelectedRoofpointIndex >= 0 Then
+                    If Me.m_SelectedRoofpointID >= 0 Then
                         Try
                             ' Roof points are shifted in screen pixels, so the grid spacing is
                             ' scaled by zoom. For example, spacing 10 at zoom 1.5 gives 15
                             ' pixels. CInt rounds to the nearest integer, and .5 rounds to
                             ' even.
-                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.SelectedRoofpointIndex).X + parentRoof.Spacing * Me.zoom), CInt(Me.m_Points(Me.SelectedRoofpointIndex).Y)), True)
+                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.m_SelectedRoofpointID).X + parentRoof.Spacing * Me.ScaleFactor), CInt(Me.m_Points(Me.m_SelectedRoofpointID).Y)), True)
                         Catch ex As Exception
                             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                         End Try
@@ -133,9 +133,9 @@ Partial Public Class RoofElemente
 
             Case HotKeys.MoveLeft
                 If Me.DachModus = enumDachModus.GestellsystemEbene Then
-                    If Me.SelectedRoofpointIndex >= 0 Then
+                    If Me.m_SelectedRoofpointID >= 0 Then
                         Try
-                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.SelectedRoofpointIndex).X - parentRoof.Spacing * Me.zoom), CInt(Me.m_Points(Me.SelectedRoofpointIndex).Y)), True)
+                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.m_SelectedRoofpointID).X - parentRoof.Spacing * Me.ScaleFactor), CInt(Me.m_Points(Me.m_SelectedRoofpointID).Y)), True)
                         Catch ex As Exception
                             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                         End Try
@@ -150,9 +150,9 @@ Partial Public Class RoofElemente
 
             Case HotKeys.MoveDown
                 If Me.DachModus = enumDachModus.GestellsystemEbene Then
-                    If Me.SelectedRoofpointIndex >= 0 Then
+                    If Me.m_SelectedRoofpointID >= 0 Then
                         Try
-                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.SelectedRoofpointIndex).X), CInt(Me.m_Points(Me.SelectedRoofpointIndex).Y - parentRoof.Spacing * Me.zoom)), True)
+                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.m_SelectedRoofpointID).X), CInt(Me.m_Points(Me.m_SelectedRoofpointID).Y - parentRoof.Spacing * Me.ScaleFactor)), True)
                         Catch ex As Exception
                             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                         End Try
@@ -167,9 +167,9 @@ Partial Public Class RoofElemente
 
             Case HotKeys.MoveUp
                 If Me.DachModus = enumDachModus.GestellsystemEbene Then
-                    If Me.SelectedRoofpointIndex >= 0 Then
+                    If Me.m_SelectedRoofpointID >= 0 Then
                         Try
-                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.SelectedRoofpointIndex).X), CInt(Me.m_Points(Me.SelectedRoofpointIndex).Y + parentRoof.Spacing * Me.zoom)), True)
+                            Me.SelectedRoofpointShift(New Point(CInt(Me.m_Points(Me.m_SelectedRoofpointID).X), CInt(Me.m_Points(Me.m_SelectedRoofpointID).Y + parentRoof.Spacing * Me.ScaleFactor)), True)
                         Catch ex As Exception
                             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                         End Try

@@ -261,7 +261,7 @@ Partial Public Class RoofElemente
 
         RaiseEvent WaitingStatusChanged(False)
 
-        parentRoof.PictureBoxDach.Focus()
+        parentRoof.RoofElemente1.pictureBoxRoof.Focus()
 
     End Sub
 
@@ -291,7 +291,7 @@ Partial Public Class RoofElemente
         SpurLayer.LayerGraphics.Clear(SpurLayer.BackColor)
         ' The image is drawn at the negated picture box location, for example a location of
         ' (-120,-40) draws it at (120,40), so that it lines up with the layer origin.
-        ZeichenLayer.LayerGraphics.DrawImage(parentRoof.PictureBoxDach.Image, New Point(-parentRoof.PictureBoxDach.Location.X, -parentRoof.PictureBoxDach.Location.Y))
+        ZeichenLayer.LayerGraphics.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(-parentRoof.RoofElemente1.pictureBoxRoof.Location.X, -parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
         MarkierungsLayer.LayerGraphics.Clear(MarkierungsLayer.BackColor)
     End Sub
 End Class

@@ -23,7 +23,7 @@ Partial Public Class RoofElemente
         Next
 
         'keine Dachpunkte mehr vorhanden
-        Me.RoofPoints = DirectCast(Array.CreateInstance(GetType(PointF), 0), PointF())
+        Me.m_Points = DirectCast(Array.CreateInstance(GetType(PointF), 0), PointF())
 
     End Function
 
@@ -53,11 +53,11 @@ Partial Public Class RoofElemente
         Dim temp_points As New List(Of PointF)
 
         'Punkte ermitteln, die nicht den Zielpunkt (id) enthalten
-        For i As Integer = 0 To Me.RoofPoints.Length() - 1
+        For i As Integer = 0 To Me.m_Points.Length() - 1
             ' The point at id is left out. An id outside the range keeps every point.
             If (i = id) Then Continue For
 
-            temp_points.Add(Me.RoofPoints(i))
+            temp_points.Add(Me.m_Points(i))
         Next
 
         'Kann der Dachpunkt nicht gelöscht werden?
@@ -70,11 +70,11 @@ Partial Public Class RoofElemente
         m_RoofpointsControls.RemoveAt(id)
 
         'Eigene Punkteliste setzen
-        Me.RoofPoints = temp_points.ToArray()
+        Me.m_Points = temp_points.ToArray()
 
         ' Select the point before the deleted one. Deleting the first point selects the new first
         ' point. With no points left, nothing is marked.
-        If id > 0 And Me.RoofPoints.Length() > 1 Then
+        If id > 0 And Me.m_Points.Length() > 1 Then
             'Vorherigen Punkt markieren
             Me.SelectRoofpoint(id - 1, False)
         ElseIf m_RoofpointsControls.Count > 0 Then
@@ -82,7 +82,7 @@ Partial Public Class RoofElemente
             Me.SelectRoofpoint(0, False)
         Else
             'Es ist kein Punkt markiert
-            Me.m_markedID = -1
+            Me.m_SelectedRoofpointID = -1
         End If
 
         ' True also repaints the child controls.
@@ -105,10 +105,10 @@ Partial Public Class RoofElemente
         Me.ByShift = True
 
         'Falls ID nicht angegeben, aktuell ausgewählten Punkt verwenden
-        If (roofpointID <= -1) Then roofpointID = Me.m_markedID
+        If (roofpointID <= -1) Then roofpointID = Me.m_SelectedRoofpointID
 
         'Aktuelle Punkte
-        Dim points() As PointF = DirectCast(Me.RoofPoints.Clone(), PointF())
+        Dim points() As PointF = DirectCast(Me.m_Points.Clone(), PointF())
 
         'Punkt verschieben (X, Y nach PointF aus Point umgerechnet)
         points(roofpointID) = New Point(CInt((newPosition.X + Origin_cm.X) * Zeichung2D_Sqm_cm + Me.Zeichung2D_Size_px / 2 + m_OffsetXTemp_cm), CInt((Origin_cm.Y - newPosition.Y) * Zeichung2D_Sqm_cm + Me.Zeichung2D_Size_px / 2 + m_OffsetYTemp_cm))
@@ -120,7 +120,7 @@ Partial Public Class RoofElemente
                 If Me.CheckRoofPoints(points) Then
 
                     'Geänderte Punkte setzen
-                    Me.RoofPoints = points
+                    Me.m_Points = points
 
                     ' Any exception from this redraw is discarded. The later redraw still runs.
                     Try
@@ -136,7 +136,7 @@ Partial Public Class RoofElemente
         End If
 
         ' Keep the marked index so it can be selected again and written back after the redraw.
-        Dim markedID As Integer = Me.m_markedID
+        Dim markedID As Integer = Me.m_SelectedRoofpointID
 
         Me.Invalidate(True)
 
@@ -147,7 +147,7 @@ Partial Public Class RoofElemente
 
         Me.SetDachkonstruktion(True)
 
-        Me.m_markedID = markedID
+        Me.m_SelectedRoofpointID = markedID
 
         If Me.ListeDachkonstruktion.Count = 0 Then
             Me.SetDachkonstruktion(True)
@@ -191,16 +191,16 @@ Partial Public Class RoofElemente
         If index >= 0 Then
             'neuen Punkt in der Erfassung einfügen
 
-            newPoints = DirectCast(Array.CreateInstance(GetType(PointF), Me.RoofPoints.Length() + 1), PointF())
+            newPoints = DirectCast(Array.CreateInstance(GetType(PointF), Me.m_Points.Length() + 1), PointF())
 
-            For i = 0 To Me.RoofPoints.Length() - 1
+            For i = 0 To Me.m_Points.Length() - 1
                 'vordere Punkte umspeichern
                 If i <= index Then
                     'bis Index
-                    newPoints(i) = Me.RoofPoints(i)
+                    newPoints(i) = Me.m_Points(i)
                 Else
                     'ab Index + 1
-                    newPoints(i + 1) = Me.RoofPoints(i)
+                    newPoints(i + 1) = Me.m_Points(i)
                 End If
             Next
 
@@ -211,25 +211,25 @@ Partial Public Class RoofElemente
             If AreRoofpointsClosed(newPoints) Then
                 'Das Dach ist fertig
                 If CheckRoofSurface(newPoints) Then
-                    Me.RoofPoints = newPoints
+                    Me.m_Points = newPoints
                 End If
             Else
-                Me.RoofPoints = newPoints
+                Me.m_Points = newPoints
             End If
 
-        ElseIf Me.m_markedID >= 0 Then
+        ElseIf Me.m_SelectedRoofpointID >= 0 Then
             'neuen Punkt hinter dem markierten Punkt einfügen
-            index = Me.m_markedID
+            index = Me.m_SelectedRoofpointID
 
             Return AddRoofPoint(position, index)
 
         Else
             'neuen Punkt an Erfassung anhängen
 
-            newPoints = DirectCast(Array.CreateInstance(GetType(PointF), Me.RoofPoints.Length() + 1), PointF())
+            newPoints = DirectCast(Array.CreateInstance(GetType(PointF), Me.m_Points.Length() + 1), PointF())
 
-            For i = 0 To Me.RoofPoints.Length() - 1
-                newPoints(i) = Me.RoofPoints(i)
+            For i = 0 To Me.m_Points.Length() - 1
+                newPoints(i) = Me.m_Points(i)
             Next
 
             newPoints(newPoints.Length() - 1) = position
@@ -237,10 +237,10 @@ Partial Public Class RoofElemente
             If AreRoofpointsClosed(newPoints) Then
                 'Das Dach ist fertig
                 If CheckRoofSurface(newPoints) Then
-                    Me.RoofPoints = newPoints
+                    Me.m_Points = newPoints
                 End If
             Else
-                Me.RoofPoints = newPoints
+                Me.m_Points = newPoints
             End If
         End If
 
@@ -284,16 +284,16 @@ Partial Public Class RoofElemente
 #Region "Punkte sortieren schließen"
 
         'Punkt hinter dem markierten Punkt ans Ende verschieben
-        If Me.m_markedID <> m_Points.Length() - 2 Then
+        If Me.m_SelectedRoofpointID <> m_Points.Length() - 2 Then
             ' When the marked point is not second to last, the point right after it moves to the
             ' end and the points between shift down one. Example with five points and the marked
             ' index 1: the order becomes 0, 1, 3, 4, 2. The marked index must leave a following
             ' point in the array.
             punktUmspeichern = True
 
-            helppoint = m_Points(Me.m_markedID + 1)
+            helppoint = m_Points(Me.m_SelectedRoofpointID + 1)
 
-            For i = Me.m_markedID + 1 To m_Points.Length() - 2
+            For i = Me.m_SelectedRoofpointID + 1 To m_Points.Length() - 2
                 m_Points(i) = m_Points(i + 1)
             Next i
 

@@ -26,7 +26,7 @@ Partial Public Class RoofElemente
         '   Höchstens ein Roofpoint ist auf einmal selektiert. Alle anderen sind deselektiert.
         '
 
-        Me.selectedRoofpoint = id
+        Me.m_SelectedRoofpointID = id
         ' selectedRoofpoint keeps a negative id even though the last point is then shown as
         ' selected. UpdateDachAnzeige then takes the no-selection branch.
         If id >= 0 Then ' speziell nur einen selektieren
@@ -61,13 +61,13 @@ Partial Public Class RoofElemente
     Public Sub UpdateDachAnzeige(ByVal p_DachNeuInitialisierten As Boolean)
         If Not parentRoof.IsInitialized Then Exit Sub
 
-        If Me.selectedRoofpoint >= 0 And m_RoofpointsControls.Count > 0 Then
+        If Me.m_SelectedRoofpointID >= 0 And m_RoofpointsControls.Count > 0 Then
             ' Converts millimetres to centimetres relative to Origin_cm and flips Y so upward is
             ' positive. Example: positionInMM (1250, 300) with Origin_cm (100, 50) gives (25, 20).
-            RaiseEvent RoofpointPositionChanged(m_RoofpointsControls(Me.selectedRoofpoint).ID, New Point(CInt((m_RoofpointsControls(Me.selectedRoofpoint).positionInMM.X - Origin_cm.X * 10) / 10), CInt((Origin_cm.Y * 10 - m_RoofpointsControls(Me.selectedRoofpoint).positionInMM.Y) / 10)), False)
+            RaiseEvent RoofpointPositionChanged(m_RoofpointsControls(Me.m_SelectedRoofpointID).ID, New Point(CInt((m_RoofpointsControls(Me.m_SelectedRoofpointID).positionInMM.X - Origin_cm.X * 10) / 10), CInt((Origin_cm.Y * 10 - m_RoofpointsControls(Me.m_SelectedRoofpointID).positionInMM.Y) / 10)), False)
         Else
             ' With no selection, Points.Length is passed as the id and the flag is True.
-            RaiseEvent RoofpointPositionChanged(Me.Points.Length, New Point(0, 0), True)
+            RaiseEvent RoofpointPositionChanged(Me.m_Points.Length, New Point(0, 0), True)
         End If
 
         ' Roof data is only recomputed, redrawn and announced when the roof was newly set up.
@@ -85,20 +85,20 @@ Partial Public Class RoofElemente
     Public Sub SelectedRoofpointShift(ByVal newLocation As PointF, Optional ByVal ende As Boolean = False)
         ' Set before the guards, so a call that is ignored still marks the move as a shift.
         Me.ByShift = True
-        If Me.selectedRoofpoint <= -1 Then Exit Sub
-        If Me.selectedRoofpoint >= m_RoofpointsControls.Count Then Exit Sub
+        If Me.m_SelectedRoofpointID <= -1 Then Exit Sub
+        If Me.m_SelectedRoofpointID >= m_RoofpointsControls.Count Then Exit Sub
 
         ' Checks run on a copy. Me.Points is only replaced once the move is final (ende) and
         ' valid.
-        Dim newPoints() As PointF = CType(Me.Points.Clone, PointF())
+        Dim newPoints() As PointF = CType(Me.m_Points.Clone, PointF())
         Dim roofpointSquareSide As Single
-        roofpointSquareSide = m_RoofpointsControls(Me.selectedRoofpoint).SquareSide
+        roofpointSquareSide = m_RoofpointsControls(Me.m_SelectedRoofpointID).SquareSide
 
         If Not (newLocation.X < 0) AndAlso Not (newLocation.Y < 0) Then
-            If newLocation.X + Me.RoofPointSize / 2 <> newPoints(Me.selectedRoofpoint).X Or newLocation.Y + Me.RoofPointSize / 2 <> newPoints(Me.selectedRoofpoint).Y Then
+            If newLocation.X + Me.RoofPointSize / 2 <> newPoints(Me.m_SelectedRoofpointID).X Or newLocation.Y + Me.RoofPointSize / 2 <> newPoints(Me.m_SelectedRoofpointID).Y Then
                 ' The marker's half square side is added to the offset so the point is taken at
                 ' the marker's centre.
-                newPoints(Me.selectedRoofpoint) = New Point(CInt(PixelToMM(newLocation.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(newLocation.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))
+                newPoints(Me.m_SelectedRoofpointID) = New Point(CInt(PixelToMM(newLocation.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(newLocation.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))
 
                 Try
                     If AreRoofpointsClosed(newPoints) Then
@@ -107,7 +107,7 @@ Partial Public Class RoofElemente
                             ' only needs IsRoofPointShiftPossible.
                             If IsRoofPointShiftPossible(newPoints) Then
                                 If ende = True Then
-                                    Me.Points = newPoints
+                                    Me.m_Points = newPoints
                                     ' Only a closed contour rebuilds the roof data (True). An open
                                     ' one only refreshes the position display.
                                     UpdateDachAnzeige(True)
@@ -129,7 +129,7 @@ Partial Public Class RoofElemente
                         End If
                     ElseIf IsRoofPointShiftPossible(newPoints) Then
                         If ende = True Then
-                            Me.Points = newPoints
+                            Me.m_Points = newPoints
                             UpdateDachAnzeige(False)
                             SetRoofpointLocation(newLocation)
                             Try
@@ -150,10 +150,10 @@ Partial Public Class RoofElemente
 
         ' Reached when the location is negative or a check failed. The point then goes back to its
         ' stored selected position.
-        If m_SelectedRoofpointPosition.X <> m_Points(Me.selectedRoofpoint).X Or m_SelectedRoofpointPosition.Y <> m_Points(Me.selectedRoofpoint).Y Then
-            newPoints(Me.selectedRoofpoint) = New Point(CInt(PixelToMM(m_SelectedRoofpointPosition.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(m_SelectedRoofpointPosition.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))
+        If m_SelectedRoofpointPosition.X <> m_Points(Me.m_SelectedRoofpointID).X Or m_SelectedRoofpointPosition.Y <> m_Points(Me.m_SelectedRoofpointID).Y Then
+            newPoints(Me.m_SelectedRoofpointID) = New Point(CInt(PixelToMM(m_SelectedRoofpointPosition.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(m_SelectedRoofpointPosition.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))
             updateDatagrid()
-            Me.Points = newPoints
+            Me.m_Points = newPoints
             UpdateDachAnzeige(True)
             SetRoofpointLocation(newLocation)
             Try

@@ -17,7 +17,7 @@ Partial Public Class RoofElemente
 
         Dim VirtualDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung
 
-        VirtualDachzeichnung = Me.parentRoof.DachData
+        VirtualDachzeichnung = Me.parentRoof.DatenZeichnung
 
         ' Pultdach corners are chosen by coordinates only, with no angle. An empty list returns 0.
         If VirtualDachzeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
@@ -144,7 +144,7 @@ Partial Public Class RoofElemente
         Dim gp As System.Drawing.Drawing2D.GraphicsPath
 
         gp = New System.Drawing.Drawing2D.GraphicsPath
-        If pts Is Nothing Then pts = Me.Points
+        If pts Is Nothing Then pts = Me.m_Points
 
         ' Any exception from building the path or the region, including a missing point array,
         ' counts as not closed.
@@ -203,7 +203,7 @@ Partial Public Class RoofElemente
     Private Sub DrawRoofpointSpur(ByVal newlocation As PointF, ByVal geschlossen As Boolean)
         Dim graphix As System.Drawing.Graphics
 
-        Me.AktiverDachpunkt = Nothing
+        Me.m_SelectedRoofpointID = Nothing
         Me.DachPunktPositionX_Rel = CInt(Me.MassstabX.Umrechnen(newlocation.X + Me.m_RoofpointSize_cm / 2))
         Me.RoofPointPositionRel = CInt(Me.MassstabY.Umrechnen(newlocation.Y + Me.m_RoofpointSize_cm / 2))
         Me.SpurEbene.Groesse = Me.EbenenGroesse
@@ -219,12 +219,12 @@ Partial Public Class RoofElemente
                 Me.SpurEbene.Graphics.Clear(Me.SpurEbene.Hintergrundfarbe)
                 ' The roof image is drawn at the negative of DachBild's location. E.g. DachBild at
                 ' (20, 30) draws at (-20, -30), so the image lines up with this panel's origin.
-                Me.DachEbene.Graphics.DrawImage(Me.parentRoof.DachBild.Image, New Point(-Me.parentRoof.DachBild.Location.X, -Me.parentRoof.DachBild.Location.Y))
+                Me.DachEbene.Graphics.DrawImage(Me.parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(-Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, -Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
             Else
                 graphix = Me.SpurEbene.Graphics
                 graphix.Clear(Me.SpurEbene.Hintergrundfarbe)
                 Me.PunktEbene.Graphics.Clear(Me.PunktEbene.Hintergrundfarbe)
-                Me.DachEbene.Graphics.DrawImage(Me.parentRoof.DachBild.Image, New Point(-Me.parentRoof.DachBild.Location.X, -Me.parentRoof.DachBild.Location.Y))
+                Me.DachEbene.Graphics.DrawImage(Me.parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(-Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, -Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
             End If
 
             If geschlossen Then

@@ -45,7 +45,7 @@ Public Sub DrawDachPunkte(ByRef p_Graphic As System.Drawing.Graphics, Optional B
 
 				myRegion = New Region(myPath)
 
-				If -Me.parentRoof.UTMRocor.Location.X >= Me.parentRoof.UTMRocor.Size.Width Then
+				If -Me.parentRoof.RoofElemente1.Location.X >= Me.parentRoof.RoofElemente1.Size.Width Then
 					myRegion.Translate(p_OffsetX, p_OffsetY)
 				Else
 					myRegion.Translate(p_OffsetX, p_OffsetY)
@@ -95,18 +95,18 @@ End Sub
 		roofpointDeleted = DirectCast(sender, Roofpoint).RoofPointId
 
 		' The new outline has one point fewer than Points; the deleted point is simply not copied.
-		PointsToConnect = Array.CreateInstance(GetType(PointF), Me.Points.Length - 1)
+		PointsToConnect = Array.CreateInstance(GetType(PointF), Me.m_Points.Length - 1)
 
 		'All points from 0..RoofPointDeleted-1
 		For i = 0 To roofpointDeleted - 1
-			PointsToConnect(i) = DirectCast(Me.Points, PointF())(i)
+			PointsToConnect(i) = DirectCast(Me.m_Points, PointF())(i)
 		Next
 
 		'All points from RoofPointDeleted+1..end and reset the roofpoint ids
-		For j = roofpointDeleted To Me.Points.Length - 2 'Because starts with index 0
+		For j = roofpointDeleted To Me.m_Points.Length - 2 'Because starts with index 0
 			'j is the index of my roofpoint after deletion
 			'j + 1 is the index of my roofpoint before deletion
-			PointsToConnect(j) = DirectCast(Me.Points, PointF())(j + 1)
+			PointsToConnect(j) = DirectCast(Me.m_Points, PointF())(j + 1)
 			' Each following control moves down one index, so its id becomes j. This runs before
 			' RemoveAt, so index j + 1 still points at the control as it was before deletion.
 			Me.m_RoofpointsControls(j + 1).RoofPointId = j
@@ -114,11 +114,11 @@ End Sub
 
 		If Me.isNotConnectedToPoint(PointsToConnect) Then
 			Me.m_RoofpointsControls.RemoveAt(roofpointDeleted)
-			Me.Points = PointsToConnect
+			Me.m_Points = PointsToConnect
 
 			' The connection before the deleted point is removed. If the first point was deleted,
 			' or only one point is left, connection 0 is removed instead.
-			If roofpointDeleted > 0 And Me.Points.Length > 1 Then
+			If roofpointDeleted > 0 And Me.m_Points.Length > 1 Then
 				Me.Removeconnection(roofpointDeleted - 1)
 			Else
 				Me.Removeconnection(0)
@@ -157,7 +157,7 @@ End Sub
 			gr.DrawImage(Me.Hintergrundebene.Image, 0, 0)
 
 			Try
-				Me.DrawModulFelder(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+				Me.DrawModulFelder(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 				If Me.Dachmodus <> enumDachModus.GestellsystemEbene Then
 					' This inner Try lets obstacles, junction boxes, cables and the arrow still be
 					' drawn when drawing the modules or shading fails.
@@ -168,37 +168,37 @@ End Sub
 						' module has WechselrichterSetzen set.
 						If Me.m_ListePVModule.Count > 0 Then
 							If Me.m_ListePVModule(0).WechselrichterSetzen IsNot Nothing Then
-								Me.DrawModulballastierung(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+								Me.DrawModulballastierung(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 							End If
 						End If
 					Catch ex As Exception
 					End Try
 				Else
 					If Me.parentRoof.isVorschau() Then Me.DrawModule(gr)
-					Me.DrawQuerlattung(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y, 0)
-					Me.DrawSchienen(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
-					Me.DrawHaken(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+					Me.DrawQuerlattung(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y, 0)
+					Me.DrawSchienen(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
+					Me.DrawHaken(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 					If Me.ListeBuegel.Count > 0 Then
-						Me.DrawModuleSchema(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+						Me.DrawModuleSchema(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 					End If
 
 					' Pruefung, ob die Liste PVModule groesser als 0 ist. (Modulliste)
 					' Pruefung, ob das erste Element der Liste PVModule nicht gleich nothing ist. (Modulliste)
 					' Dient dazu, dass sobald ein Modul im Layer Modulebene platziert wurde. Die Kabelverbindung sichtbar wird.
 					If Me.m_ListePVModule.Count > 0 AndAlso Not Me.m_ListePVModule(0).WechselrichterSetzen Is Nothing Then
-						Me.DrawModulballastierung(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+						Me.DrawModulballastierung(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 					End If
 
-					Me.DrawVerblechung(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
-					Me.DrawBuegel(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
-					Me.DrawDachPunkte(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+					Me.DrawVerblechung(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
+					Me.DrawBuegel(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
+					Me.DrawDachPunkte(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 				End If
 
 				Me.DrawStoerobjekte(gr)
 
 				If Me.Dachmodus = enumDachModus.StrangverschaltungVekabelungsEbene Then
-					Me.drawAnschlussDose(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
-					Me.drawKabel(gr, parentRoof.UTMRocor.Location.X, parentRoof.UTMRocor.Location.Y)
+					Me.drawAnschlussDose(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
+					Me.drawKabel(gr, parentRoof.RoofElemente1.Location.X, parentRoof.RoofElemente1.Location.Y)
 				End If
 
 				parentRoof.drawZiegelraster(gr)
@@ -279,8 +279,8 @@ End Sub
 		Dim modulbreite As Single
 		Dim modulhoehe As Single
 
-		modulbreite = Me.DrawModulFaktor
-		modulhoehe = Me.DrawModulFaktor
+		modulbreite = Me.ScaleFactor
+		modulhoehe = Me.ScaleFactor
 
 		Dim modSize As System.Drawing.Size
 

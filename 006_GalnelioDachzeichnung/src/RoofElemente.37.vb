@@ -270,7 +270,7 @@ Partial Public Class RoofElemente
         ' current module ID recorded. Calls with a later begin skip modules before that index.
         If begin = 0 Then
             'Scrollposition der Zeichenfläche merken
-            Me.DachDaten.ScrollPositionen(parentRoof.ZeichnungsPanel.Name) = New Point(-parentRoof.ZeichnungsPanel.AutoScrollPosition.X, -parentRoof.ZeichnungsPanel.AutoScrollPosition.Y)
+            Me.DachDaten.ScrollPositionen(parentRoof.RoofFrame.Name) = New Point(-parentRoof.RoofFrame.AutoScrollPosition.X, -parentRoof.RoofFrame.AutoScrollPosition.Y)
 
             lastSelectedID = Me.ModulID
         End If

@@ -144,7 +144,7 @@ Partial Public Class RoofElemente
         Try
             ' The background is drawn first so the tracks from the previous mouse position are
             ' painted over.
-            Me.BufferedGraphic.Graphics.DrawImage(parentRoof.pnlRoof.BackgroundImage, New Point(-parentRoof.pnlRoof.AutoScrollPosition.X, -parentRoof.pnlRoof.AutoScrollPosition.Y))
+            Me.BufferedGraphic.Graphics.DrawImage(parentRoof.RoofFrame.BackgroundImage, New Point(-parentRoof.RoofFrame.AutoScrollPosition.X, -parentRoof.RoofFrame.AutoScrollPosition.Y))
             ' Locks the track to one axis by dropping the other offset.
             Select Case m_VerschiebensModus
                 Case enumVerschiebungsModus.Horizontal
@@ -165,8 +165,8 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub DrawModule(ByRef p_Graphic As Graphics)
-        Dim offsetX As Integer = parentRoof.pnlRoof.AutoScrollPosition.X
-        Dim offsetY As Integer = parentRoof.pnlRoof.AutoScrollPosition.Y
+        Dim offsetX As Integer = parentRoof.RoofFrame.AutoScrollPosition.X
+        Dim offsetY As Integer = parentRoof.RoofFrame.AutoScrollPosition.Y
         If Me.DachModus <> enumDachModus.GestellsystemEbene Then
             For Each modul As PVModul In ListePVModule
                 modul.UpdateModulBild()
@@ -186,7 +186,7 @@ Partial Public Class RoofElemente
         End If
         ' Pen width scales with zoom, e.g. 10 pixels at zoom 2. Edges are drawn after the modules
         ' so they lie on top.
-        Dim kantenPen As New Pen(parentRoof.Einstellungen.KantenFarbe, 5.0F * Me.Zoomfaktor)
+        Dim kantenPen As New Pen(parentRoof.Einstellungen.KantenFarbe, 5.0F * Me.ScaleFactor)
         Dim kantenPunkte As Tuple(Of Point, Point)
         For Each modul As PVModul In ListePVModule
             If modul.KantenAbstand > 0 Then

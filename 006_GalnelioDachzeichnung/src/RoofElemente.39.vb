@@ -78,7 +78,7 @@ Partial Public Class RoofElemente
                             ' The frame width grows with Skalaierungsfaktor, so a factor of
                             ' 0.5 gives a 4-pixel pen. The rectangle itself is rounded to
                             ' whole pixels by CType.
-                            p_Graphic.DrawRectangle(New Pen(Pen, 8 * Me.Skalaierungsfaktor), CType(.X + p_OffsetX, Integer), CType(.Y + p_OffsetY, Integer), CType(.Size.Width, Integer), CType(.Size.Height, Integer))
+                            p_Graphic.DrawRectangle(New Pen(Pen, 8 * Me.ScaleFactor), CType(.X + p_OffsetX, Integer), CType(.Y + p_OffsetY, Integer), CType(.Size.Width, Integer), CType(.Size.Height, Integer))
                         End With
                     End If
                 Next
@@ -103,22 +103,22 @@ Partial Public Class RoofElemente
                                 .Ballastierung.Gelb = Double.MinValue Then
 
                                 'Lila Wert anzeigen (mittig)
-                                stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Lila), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Lila), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                 ' The value is measured even when it is not drawn. A Lila
                                 ' value of zero or below prints nothing.
                                 If .Ballastierung.Lila > 0 Then
-                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Lila), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
+                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Lila), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
                                 End If
 
                                 'Beschriftung anzeigen (unten mittig)
-                                stringSize = MeasureString(p_Graphic, .Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                stringSize = MeasureString(p_Graphic, .Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                 ' The label sits flush with the bottom edge, centred
                                 ' horizontally.
-                                p_Graphic.DrawString(.Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height)))
+                                p_Graphic.DrawString(.Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height)))
                             Else
                                 drawPoint = New PointF
 
-                                textSize = MeasureString(p_Graphic, .Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                textSize = MeasureString(p_Graphic, .Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                 ' Horizontal centring: a module 100 wide and a text 30 wide
                                 ' give a start at .X + 35. The same label size is used for all
                                 ' three candidate positions.
@@ -135,43 +135,43 @@ Partial Public Class RoofElemente
                                     drawPoint = drawPointMitte
                                 End If
 
-                                p_Graphic.DrawString(.Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, drawPoint)
+                                p_Graphic.DrawString(.Ballastierung.Beschriftung, New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, drawPoint)
 
 #Region "PositiveWerte"
 
                                 'Positiven Gelben Wert anzeigen (unten mittig)
                                 If .Ballastierung.Gelb > 0 Then
-                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Gelb), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Gelb), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                     ' The white box under each positive value hides the frame
                                     ' and any label already drawn at the same spot. Values of
                                     ' zero or below are not drawn at all.
                                     p_Graphic.FillRectangle(Brushes.White, CSng(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5), .Y + p_OffsetY + (.Size.Height - stringSize.Height), stringSize.Width, stringSize.Height)
-                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Gelb), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height)))
+                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Gelb), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height)))
                                 End If
 
                                 'Positiven Blauen Wert anzeigen (oben mittig)
                                 If .Ballastierung.Blau > 0 Then
-                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Blau), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Blau), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                     p_Graphic.FillRectangle(Brushes.White, CSng(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5), .Y + p_OffsetY, stringSize.Width, stringSize.Height)
-                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Blau), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY))
+                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Blau), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width) * 0.5, .Y + p_OffsetY))
                                 End If
 
                                 'Positiven Rauch Wert anzeigen (links mittig)
                                 If .Ballastierung.Rauch > 0 Then
-                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Rauch), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Rauch), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                     ' Centred on the left edge, so half of it lies outside the
                                     ' module: a text 40 wide starts 20 left of .X.
                                     p_Graphic.FillRectangle(Brushes.White, CSng(.X + p_OffsetX - stringSize.Width * 0.5), CSng(.Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5), stringSize.Width, stringSize.Height)
-                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Rauch), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX - stringSize.Width * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
+                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Rauch), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX - stringSize.Width * 0.5, .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
                                 End If
 
                                 'Positiven Orange Wert anzeigen (rechts mittig)
                                 If .Ballastierung.Orange > 0 Then
-                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Orange), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor))
+                                    stringSize = MeasureString(p_Graphic, ObjectInString(.Ballastierung.Orange), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor))
                                     ' Centred on the right edge: a module 100 wide and a text
                                     ' 40 wide give a start at .X + 80.
                                     p_Graphic.FillRectangle(Brushes.White, CSng(.X + p_OffsetX + (.Size.Width - stringSize.Width * 0.5)), CSng(.Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5), stringSize.Width, stringSize.Height)
-                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Orange), New Font(FontFamily.GenericMonospace, 20 * Me.Skalaierungsfaktor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width * 0.5), .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
+                                    p_Graphic.DrawString(ObjectInString(.Ballastierung.Orange), New Font(FontFamily.GenericMonospace, 20 * Me.ScaleFactor), Brushes.Black, New PointF(.X + p_OffsetX + (.Size.Width - stringSize.Width * 0.5), .Y + p_OffsetY + (.Size.Height - stringSize.Height) * 0.5))
                                 End If
 #End Region
                             End If

@@ -89,12 +89,12 @@ Partial Public Class RoofElemente
                         ' AutoScrollPosition is negative when scrolled, so adding it moves the
                         ' frame into view. The 1 pixel offset and the width minus pen width
                         ' keep the frame inside the module.
-                        p_Graphic.DrawRectangle(stift, m_ListePVModule(k).Location.X + parentRoof.PanelDach.AutoScrollPosition.X + 1, m_ListePVModule(k).Location.Y + parentRoof.PanelDach.AutoScrollPosition.Y + 1, m_ListePVModule(k).ModulGroesse.Width - stift.Width, m_ListePVModule(k).ModulGroesse.Height - stift.Width)
+                        p_Graphic.DrawRectangle(stift, m_ListePVModule(k).Location.X + parentRoof.RoofFrame.AutoScrollPosition.X + 1, m_ListePVModule(k).Location.Y + parentRoof.RoofFrame.AutoScrollPosition.Y + 1, m_ListePVModule(k).ModulGroesse.Width - stift.Width, m_ListePVModule(k).ModulGroesse.Height - stift.Width)
 
                         If m_ListePVModule(k).IsSelected Then
                             ' Selected modules get a 5 by 5 red marker at the lower left
                             ' corner, starting 1 pixel left of it.
-                            p_Graphic.FillRectangle(Brushes.Red, New Rectangle(New Point(m_ListePVModule(k).Location.X + parentRoof.PanelDach.AutoScrollPosition.X - 1, CInt(m_ListePVModule(k).Location.Y + parentRoof.PanelDach.AutoScrollPosition.Y + m_ListePVModule(k).ModulGroesse.Height - 5.0F)), New Size(5, 5)))
+                            p_Graphic.FillRectangle(Brushes.Red, New Rectangle(New Point(m_ListePVModule(k).Location.X + parentRoof.RoofFrame.AutoScrollPosition.X - 1, CInt(m_ListePVModule(k).Location.Y + parentRoof.RoofFrame.AutoScrollPosition.Y + m_ListePVModule(k).ModulGroesse.Height - 5.0F)), New Size(5, 5)))
                         End If
                     Next
                 End If
@@ -131,7 +131,7 @@ Partial Public Class RoofElemente
         If m_ListeStoerObjekte IsNot Nothing Then
             For i As Integer = 0 To m_ListeStoerObjekte.Count - 1
                 If m_ListeStoerObjekte(i).Bild IsNot Nothing Then
-                    p_Graphic.DrawImage(m_ListeStoerObjekte(i).Bild, New Point(m_ListeStoerObjekte(i).Location.X + parentRoof.PanelDach.AutoScrollPosition.X, m_ListeStoerObjekte(i).Location.Y + parentRoof.PanelDach.AutoScrollPosition.Y))
+                    p_Graphic.DrawImage(m_ListeStoerObjekte(i).Bild, New Point(m_ListeStoerObjekte(i).Location.X + parentRoof.RoofFrame.AutoScrollPosition.X, m_ListeStoerObjekte(i).Location.Y + parentRoof.RoofFrame.AutoScrollPosition.Y))
                 End If
             Next
         End If
@@ -195,8 +195,8 @@ Partial Public Class RoofElemente
             Return Nothing
         End If
 
-        Dim zoomX As Single = Zoomfaktor
-        Dim zoomY As Single = Zoomfaktor
+        Dim zoomX As Single = ScaleFactor
+        Dim zoomY As Single = ScaleFactor
         ' Removes the view offset, divides out the zoom and subtracts half the frame width.
         ' For example, mouse 250, offset 50, zoom 2 and frame 20 give 2000/2 - 200/4 = 950.
         Dim posX As Single = (p_MousePosition.X - m_OffsetXTemp_cm) * 10 / zoomX - Rahmenbreite * 10 / (2 * zoomX)

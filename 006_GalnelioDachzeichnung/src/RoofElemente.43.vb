@@ -35,7 +35,7 @@ Partial Public Class RoofElemente
 
         RaiseEvent WaitingStatusChanged(True)
 
-        Me.Parent.CreateGraphics.DrawImage(parentRoof.RoofPicture.Image, New Point(0 - parentRoof.RoofPicture.Location.X, 0 - parentRoof.RoofPicture.Location.Y))
+        Me.Parent.CreateGraphics.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.X, 0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
 
         For i As Integer = 0 To m_ListeStoerObjekte.Count - 1
             If m_ListeStoerObjekte(i).Marking Then
@@ -112,9 +112,9 @@ Partial Public Class RoofElemente
     ''' Only the first entry with a matching id is updated. If no id matches, nothing changes.
     ''' </summary>
     Private Sub setzePositionDataDachObjekt(ByVal p_ID As Integer, ByVal p_posX_m As Single, ByVal p_posY_m As Single)
-        For i As Integer = 0 To parentRoof.DatenDachzeichnung.ListeDachobjekte.Count - 1
-            If parentRoof.DatenDachzeichnung.ListeDachobjekte(i).id = p_ID Then
-                parentRoof.DatenDachzeichnung.ListeDachobjekte(i).Position_m = New PointF(p_posX_m, p_posY_m)
+        For i As Integer = 0 To parentRoof.DatenZeichnung.ListeDachobjekte.Count - 1
+            If parentRoof.DatenZeichnung.ListeDachobjekte(i).id = p_ID Then
+                parentRoof.DatenZeichnung.ListeDachobjekte(i).Position_m = New PointF(p_posX_m, p_posY_m)
                 Exit For
             End If
         Next

@@ -64,8 +64,8 @@ Partial Public Class RoofElemente
             ' This temporary control is built from the source only to be moved to the target.
             ' The object returned is a second control built from its cloned data.
             disturObjectNewControl = New Dachobjekt(Me, disturObjectNew.getDisturObjekt(False),
-                                                    ScaleFactor_cm_Pixel,
-                                                    ScaleFactor_cm_Pixel,
+                                                    ScaleFactor,
+                                                    ScaleFactor,
                                                     Me.Width / 2.0F + m_OffsetXTemp_cm,
                                                     Me.Width / 2.0F + m_OffsetYTemp_cm, disturObjectNew.getRelativeFormOriginCenterX, _
                                                                                         disturObjectNew.getRelativeFormOriginCenterY)
@@ -83,10 +83,10 @@ Partial Public Class RoofElemente
             horPositionDisturObjekt = p_position.X - disturObjectNewControl.LocationRelativeToFormOriginInUnit.X
 
             'ScaleFactor_cm_Pixel into account
-            horPositionDisturObjekt = horPositionDisturObjekt / ScaleFactor_cm_Pixel
+            horPositionDisturObjekt = horPositionDisturObjekt / ScaleFactor
 
             verPositionDisturObjekt = p_position.Y - disturObjectNewControl.LocationRelativeToFormOriginInUnit.Y
-            verPositionDisturObjekt = verPositionDisturObjekt / ScaleFactor_cm_Pixel
+            verPositionDisturObjekt = verPositionDisturObjekt / ScaleFactor
 
             disturObjectNewControl.moveRelative(horPositionDisturObjekt, verPositionDisturObjekt)
 
@@ -105,8 +105,8 @@ Partial Public Class RoofElemente
             disturObjectData.Position = New PointF(disturObjectNewControl.PositionInCm.X / 100, disturObjectNewControl.PositionInCm.Y / 100)
 
             disturObjectNew = New Dachobjekt(Me, disturObjectData,
-                                             ScaleFactor_cm_Pixel,
-                                             ScaleFactor_cm_Pixel,
+                                             ScaleFactor,
+                                             ScaleFactor,
                                              Me.Width / 2.0F + m_OffsetXTemp_cm,
                                              Me.Width / 2.0F + m_OffsetYTemp_cm,
                                              disturObjectData.Position.X * 100,

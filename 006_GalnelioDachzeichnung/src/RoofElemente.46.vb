@@ -59,7 +59,7 @@ Partial Public Class RoofElemente
                         If zeilenanzahl * spaltenanzahl = m_listSelektiertePVModuleDieKopiertWerdenSollen.Count Then
                             ' Integer division by skalierungsgrad turns the mouse position on
                             ' the roof into unscaled roof coordinates.
-                            AddModulAb(m_MousePositionOnRoof.X \ skalierungsgrad, m_MousePositionOnRoof.Y \ skalierungsgrad, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
+                            AddModulAb(m_MousePositionOnRoof.X \ ScaleFactor, m_MousePositionOnRoof.Y \ ScaleFactor, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
                         End If
 
                         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, event_dach)
@@ -112,8 +112,8 @@ Partial Public Class RoofElemente
 
         ' Converts metres to pixels: metres × 100 gives centimetres, then scaled. For example,
         ' 0.5 m with skalierungsgrad 2 gives 100 px.
-        Dim abstandX As Object = p_abstandX_m * 100 * skalierungsgrad
-        Dim abstandY As Object = p_abstandY_m * 100 * skalierungsgrad
+        Dim abstandX As Object = p_abstandX_m * 100 * ScaleFactor
+        Dim abstandY As Object = p_abstandY_m * 100 * ScaleFactor
 
         Try
             If Not m_zwischenablageDachobjekt Is Nothing Then

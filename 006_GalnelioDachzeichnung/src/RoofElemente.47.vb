@@ -108,7 +108,7 @@ Partial Public Class RoofElemente
 
                     ' Vertical purlins are ordered left to right like rafters, horizontal ones top
                     ' to bottom.
-                    If (Me.parentRoof.Dachdaten.PfettenVertikal) Then
+                    If (Me.parentRoof.DatenZeichnung.PfettenVertikal) Then
 
                         If (Not sortierteListeDachkonstruktionen.ContainsKey(CDec(Me.ListeDachkonstruktion(i).Left_cm))) Then
                             sortierteListeDachkonstruktionen.Add(CDec(Me.ListeDachkonstruktion(i).Left_cm), Me.ListeDachkonstruktion(i))

@@ -220,8 +220,8 @@ Partial Public Class RoofElemente
                 If Not Me.ListeDachkonstruktion(i).Image Is Nothing Then
 
                     p_Graphic.DrawImageUnscaled(Me.ListeDachkonstruktion(i).Image, _
-                                                New Point(Me.ListeDachkonstruktion(i).Location.X + Me.parentRoof.PaintArea.Location.X, _
-                                                          Me.ListeDachkonstruktion(i).Location.Y + Me.parentRoof.PaintArea.Location.Y))
+                                                New Point(Me.ListeDachkonstruktion(i).Location.X + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, _
+                                                          Me.ListeDachkonstruktion(i).Location.Y + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
 
                 End If
 
@@ -252,8 +252,8 @@ Partial Public Class RoofElemente
                 If Not Me.listeQuerlattung(i).Image Is Nothing Then
 
                     p_Graphic.DrawImageUnscaled(Me.listeQuerlattung(i).Image, _
-                                                New Point(Me.listeQuerlattung(i).Location.X + Me.parentRoof.PaintArea.Location.X, _
-                                                          Me.listeQuerlattung(i).Location.Y + Me.parentRoof.PaintArea.Location.Y))
+                                                New Point(Me.listeQuerlattung(i).Location.X + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, _
+                                                          Me.listeQuerlattung(i).Location.Y + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
 
                 End If
 
@@ -273,8 +273,8 @@ Partial Public Class RoofElemente
 
             ' Redrawing the stored roof image first wipes the previous highlight before the
             ' current selection is drawn directly onto the window.
-            System.Drawing.Graphics.FromHwnd(Me.Handle).DrawImageUnscaled(Me.parentRoof.PaintArea.Image, _
-                                New Point(-Me.parentRoof.PaintArea.Location.X, -Me.parentRoof.PaintArea.Location.Y))
+            System.Drawing.Graphics.FromHwnd(Me.Handle).DrawImageUnscaled(Me.parentRoof.RoofElemente1.pictureBoxRoof.Image, _
+                                New Point(-Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, -Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
 
             For x = 0 To Me.ListeDachkonstruktion.Count - 1
 

@@ -60,7 +60,7 @@ Partial Public Class RoofElemente
 			' Auslösen, dass die Modulanderungen gemacht wurden
 			Me.onModulAnordnungGeaendert(False)
 			' With ZoomFaktor 2.0 this passes 0.5.
-			Me.zoomen(1.0F / Me.ZoomFaktor)
+			Me.zoomen(1.0F / Me.ScaleFactor)
 
 			' Mitteilen, dass die Auslegung beendet ist
 			RaiseEvent WaitingStatusChanged(False)
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
 			' Auslösen, dass die Modulanderungen gemacht wurden
 			Me.onModulAnordnungGeaendert(False)
 			' With ZoomFaktor 2.0 this passes 0.5.
-			Me.zoomen(1.0F / Me.ZoomFaktor)
+			Me.zoomen(1.0F / Me.ScaleFactor)
 
 			' Mitteilen, dass die Auslegung beendet ist
 			RaiseEvent WaitingStatusChanged(False)

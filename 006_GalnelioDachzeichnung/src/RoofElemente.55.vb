@@ -155,7 +155,7 @@ Partial Public Class RoofElemente
     ''' <param name="region">Die Region, von der der Rand bestimmt werden soll.</param>
     Private Function GetRandRegion(ByVal region As Region) As Region
         ' All four margins are equal: one mmFactor step scaled by the current zoom.
-        Dim returnValue As Region = Me.GetRandRegion(region, CSng(Globals.mmFactor * Me.zoomFactor), CSng(Globals.mmFactor * Me.zoomFactor), CSng(Globals.mmFactor * Me.zoomFactor), CSng(Globals.mmFactor * Me.zoomFactor))
+        Dim returnValue As Region = Me.GetRandRegion(region, CSng(Globals.mmFactor * Me.ScaleFactor), CSng(Globals.mmFactor * Me.ScaleFactor), CSng(Globals.mmFactor * Me.ScaleFactor), CSng(Globals.mmFactor * Me.ScaleFactor))
 
         Return returnValue
     End Function
@@ -169,7 +169,7 @@ Partial Public Class RoofElemente
 
         ' The first and third margins get 0.6 of the full margin; the second and fourth get
         ' the full margin.
-        returnValue = Me.GetRandRegion(region, CSng(Globals.mmFactor * 0.6 * Me.zoomFactor), CSng(Globals.mmFactor * 1.0F * Me.zoomFactor), CSng(Globals.mmFactor * 0.6 * Me.zoomFactor), CSng(Globals.mmFactor * 1.0F * Me.zoomFactor))
+        returnValue = Me.GetRandRegion(region, CSng(Globals.mmFactor * 0.6 * Me.ScaleFactor), CSng(Globals.mmFactor * 1.0F * Me.ScaleFactor), CSng(Globals.mmFactor * 0.6 * Me.ScaleFactor), CSng(Globals.mmFactor * 1.0F * Me.ScaleFactor))
 
         Return returnValue
     End Function
@@ -181,26 +181,26 @@ Partial Public Class RoofElemente
         Dim returnValue As Region
 
         'Abwandeln auf die Pos des Daches.
-        Dim scrollWert_left As Point = Me.parentRoof.RoofViewPort.AutosSroll
+        Dim scrollWert_left As Point = Me.parentRoof.RoofFrame.AutosSroll
         Dim scrollWert_Roof As Point = Me.parentRoof.AutosSroll
         ' X comes from the viewport's scroll and Y from the parent roof's scroll. Both are
         ' negated, so the rectangle covers the part of this panel that is currently visible.
         Dim posViewPort As Point = New Point(-scrollWert_left.X, -scrollWert_Roof.Y)
-        Dim rectViewPort As Rectangle = New Rectangle(posViewPort, Me.parentRoof.RoofViewPort.ClientRectangle.Size)
+        Dim rectViewPort As Rectangle = New Rectangle(posViewPort, Me.parentRoof.RoofFrame.ClientRectangle.Size)
         returnValue = New Region(rectViewPort)
 
         ' Sizes arrive in mm and are divided by 10, then rounded by CInt to a whole number
         ' before scaling. For example, 1255 mm gives 125.5, which CInt rounds to the even 126,
         ' and that is multiplied by mmFactor * zoomFactor. The width value fills the first two
         ' margins and the height value the last two.
-        returnValue.Intersect(Me.GetRandRegion(region, CSng(((CInt(p_breite_mm / 10) * Globals.mmFactor * Me.zoomFactor))) _
-                                                     , CSng(((CInt(p_breite_mm / 10) * Globals.mmFactor * Me.zoomFactor))) _
-                                                     , CSng(((CInt(p_hoehe_mm / 10) * Globals.mmFactor * Me.zoomFactor))) _
-                                                     , CSng(((CInt(p_hoehe_mm / 10) * Globals.mmFactor * Me.zoomFactor)))))
+        returnValue.Intersect(Me.GetRandRegion(region, CSng(((CInt(p_breite_mm / 10) * Globals.mmFactor * Me.ScaleFactor))) _
+                                                     , CSng(((CInt(p_breite_mm / 10) * Globals.mmFactor * Me.ScaleFactor))) _
+                                                     , CSng(((CInt(p_hoehe_mm / 10) * Globals.mmFactor * Me.ScaleFactor))) _
+                                                     , CSng(((CInt(p_hoehe_mm / 10) * Globals.mmFactor * Me.ScaleFactor)))))
 
         ' Shifts the clipped result by the viewport scroll so it lines up with the scrolled
         ' view.
-        returnValue.Translate(Me.parentRoof.RoofViewPort.AutosSroll.X, Me.parentRoof.RoofViewPort.AutosSroll.Y)
+        returnValue.Translate(Me.parentRoof.RoofFrame.AutosSroll.X, Me.parentRoof.RoofFrame.AutosSroll.Y)
 
         Return returnValue
     End Function
@@ -250,14 +250,14 @@ Partial Public Class RoofElemente
         Try
             Dim rgRoofInner As Region = Nothing
 
-            If Me.RoofPoints Is Nothing Then
+            If Me.m_Points Is Nothing Then
                 Return
             End If
 
-            If Me.RoofPoints IsNot Nothing Then
+            If Me.m_Points IsNot Nothing Then
                 ' An empty point array empties the roof region and the border, so the valid
                 ' and free regions become empty too.
-                If Me.RoofPoints.Length <= 0 Then
+                If Me.m_Points.Length <= 0 Then
                     rgRoofInner = New Region()
                     rgRoofInner.MakeEmpty()
                     Me.m_RoofRegion.MakeEmpty()

@@ -326,7 +326,7 @@ Partial Public Class RoofElemente
         End If
         ' The spacing goes from mm to cm and then to pixels. For example, 20 mm at 4 px/cm adds 8
         ' px, and a width of 100.4 px becomes CInt(108.4) = 108.
-        rect = New Rectangle(location, New Size(CInt(Size.Width + width_mm / 10 * Me.SizePixelPerCentimeter), CInt(Size.Height + Height_mm / 10 * Me.SizePixelPerCentimeter)))
+        rect = New Rectangle(location, New Size(CInt(Size.Width + width_mm / 10 * Me.ScaleFactor), CInt(Size.Height + Height_mm / 10 * Me.ScaleFactor)))
 
         Return New Region(rect)
     End Function

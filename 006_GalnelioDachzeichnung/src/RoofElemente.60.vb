@@ -48,7 +48,7 @@ Partial Public Class RoofElemente
             g = Me.Graphics
             ' The plan image is painted first so the previous line and label are covered before
             ' the new ones are drawn.
-            g.DrawImage(parentRoof.ebene_1.Image, New Point(0 - parentRoof.ebene_1.Location.X, 0 - parentRoof.ebene_1.Location.Y))
+            g.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.X, 0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
             g.DrawLines(m_penBemassung, New Point() {m_MarkStartpoint, New Point(m_MarkStartpoint.X + width, m_MarkStartpoint.Y + height)})
 
             ' Pixel lengths divided by this ratio give centimetres, and /100 turns them into
@@ -88,7 +88,7 @@ Partial Public Class RoofElemente
             ' The diagonal is converted even when the frame has no size, and it is then 0.
             schraegeBemassung = CDec(schraegBemassungInMeter.ToString(""))
         Else
-            Me.Graphics.DrawImage(parentRoof.ebene_1.Image, New Point(0 - parentRoof.ebene_1.Location.X, 0 - parentRoof.ebene_1.Location.Y))
+            Me.Graphics.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.X, 0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
 
             ' With zero width or height no frame is drawn; only the empty rectangle is passed on.
             If (height = 0 Or width = 0) Then
@@ -124,7 +124,7 @@ Partial Public Class RoofElemente
         Try
 
             ' Punkte verdoppeln wegen Linienanfang und Linienende
-            Dim scD As Integer = 2 * parentRoof.strekfactor
+            Dim scD As Integer = 2 * parentRoof.ScaleFactor
 
             Dim breiteInCm As Integer
             Dim einteilung As Integer
@@ -141,16 +141,16 @@ Partial Public Class RoofElemente
             einteilung = Math.Min(scD, breiteInCm)
 
             ' Bereich zwischen den Schlitzen
-            rect = New Rectangle(New Point(CInt(m_RoofLeft_mm * Zoomfaktor / 10 + Randabstand / 2 + einteilung * Zoomfaktor / 10 / 4),
-                                           CInt(m_RoofBottom_mm * Zoomfaktor / 10 + Randabstand / 2 - einteilung / 10 / 10 * Zoomfaktor)),
-                                 New Size(CInt(breiteInCm * Zoomfaktor / 10 - einteilung * Zoomfaktor / 10 / 2),
-                                          CInt(einteilung * Zoomfaktor / 10 / 10)))
+            rect = New Rectangle(New Point(CInt(m_RoofLeft_mm * ScaleFactor / 10 + Randabstand / 2 + einteilung * ScaleFactor / 10 / 4),
+                                           CInt(m_RoofBottom_mm * ScaleFactor / 10 + Randabstand / 2 - einteilung / 10 / 10 * ScaleFactor)),
+                                 New Size(CInt(breiteInCm * ScaleFactor / 10 - einteilung * ScaleFactor / 10 / 2),
+                                          CInt(einteilung * ScaleFactor / 10 / 10)))
             rng1 = New Region(rect)
 
             ' The clip area is the plan size placed at minus the offset, so clipping happens in
             ' plan coordinates. Translate runs after Intersect; in the other order the clip would
             ' be shifted away from the shape.
-            rect2 = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.ebene_1.Bounds.Size)
+            rect2 = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.RoofElemente1.pictureBoxRoof.Bounds.Size)
             rng = New Region(rect2)
             rng.Intersect(rng1)
             rng.Translate(p_OffsetX, p_OffsetY)
@@ -159,26 +159,26 @@ Partial Public Class RoofElemente
             ' Ab hier Schlitze 
 
             ' Anfangsdach
-            rect2 = New Rectangle(New Point(CInt(m_RoofLeft_mm * Zoomfaktor / 10 + Randabstand / 2),
-                                            CInt(m_RoofBottom_mm * Zoomfaktor / 10 + Randabstand / 2 - einteilung * Zoomfaktor / 10 / 10)),
-                                  New Size(CInt(einteilung * Zoomfaktor / 10 / 4),
-                                           CInt(einteilung * Zoomfaktor / 10 / 10)))
+            rect2 = New Rectangle(New Point(CInt(m_RoofLeft_mm * ScaleFactor / 10 + Randabstand / 2),
+                                            CInt(m_RoofBottom_mm * ScaleFactor / 10 + Randabstand / 2 - einteilung * ScaleFactor / 10 / 10)),
+                                  New Size(CInt(einteilung * ScaleFactor / 10 / 4),
+                                           CInt(einteilung * ScaleFactor / 10 / 10)))
             rng1 = New Region(rect2)
 
-            rect = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.ebene_1.Bounds.Size)
+            rect = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.RoofElemente1.pictureBoxRoof.Bounds.Size)
             rng = New Region(rect)
             rng.Intersect(rng1)
             rng.Translate(p_OffsetX, p_OffsetY)
             p_Graphic.FillRegion(parentRoof.BrushEinteilung, rng)
 
             ' Enddach
-            rect2 = New Rectangle(New Point(CInt(m_RoofRight_mm * Zoomfaktor / 10 + Randabstand / 2 - einteilung * Zoomfaktor / 10 / 4),
-                                            CInt(m_RoofBottom_mm * Zoomfaktor / 10 + Randabstand / 2 - einteilung * Zoomfaktor / 10 / 10)),
-                                  New Size(CInt(einteilung * Zoomfaktor / 10 / 4 + 1),
-                                           CInt(einteilung / 10 / 10 * Zoomfaktor)))
+            rect2 = New Rectangle(New Point(CInt(m_RoofRight_mm * ScaleFactor / 10 + Randabstand / 2 - einteilung * ScaleFactor / 10 / 4),
+                                            CInt(m_RoofBottom_mm * ScaleFactor / 10 + Randabstand / 2 - einteilung * ScaleFactor / 10 / 10)),
+                                  New Size(CInt(einteilung * ScaleFactor / 10 / 4 + 1),
+                                           CInt(einteilung / 10 / 10 * ScaleFactor)))
             rng1 = New Region(rect2)
 
-            rect = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.ebene_1.Bounds.Size)
+            rect = New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.RoofElemente1.pictureBoxRoof.Bounds.Size)
             rng = New Region(rect)
             rng.Intersect(rng1)
             rng.Translate(p_OffsetX, p_OffsetY)

@@ -26,12 +26,12 @@ Partial Public Class RoofElemente
         se1 = New ZoneEinteilung(lngt, lnght, parentRoof.SumWidth_mm, parentRoof.SumWaste_mm)
 
         ' Randbereich unten zwischen den Ecken
-        po = New Point(m_RoofLeft_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + se1.DoubleHalfWidth * Me.ScaleFactor_mm_Pixel / 10 + startX, m_RoofBottom_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10 + startY)
+        po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + se1.DoubleHalfWidth * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
         poa = po
         ' Bottom edge width is the roof width minus both corners. With ScaleFactor_mm_Pixel 2,
         ' lngt 10000 and DoubleHalfWidth 1000, that gives (10000 - 2000) * 2 / 10 = 1600
         ' pixels.
-        siz = New Size(lngt * Me.ScaleFactor_mm_Pixel / 10 - se1.DoubleHalfWidth * Me.ScaleFactor_mm_Pixel / 10 * 2, se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(lngt * Me.ScaleFactor / 10 - se1.DoubleHalfWidth * Me.ScaleFactor / 10 * 2, se1.DoubleWaste * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -46,9 +46,9 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
 
         ' Eckbereich unten links
-        po = New Point(m_RoofLeft_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + startX, m_RoofBottom_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10 + startY)
+        po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
         poa = po
-        siz = New Size(se1.DoubleHalfWidth * Me.ScaleFactor_mm_Pixel / 10, se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.DoubleHalfWidth * Me.ScaleFactor / 10, se1.DoubleWaste * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -60,10 +60,10 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.mounting, reg1)
 
         ' Eckbereich unten rechts
-        po = New Point(m_RoofRight_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.DoubleHalfWidth * Me.ScaleFactor_mm_Pixel / 10 + startX, m_RoofBottom_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10 + startY)
+        po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleHalfWidth * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
         poa = po
         ' One pixel wider than the bottom left corner.
-        siz = New Size(se1.DoubleHalfWidth * Me.ScaleFactor_mm_Pixel / 10 + 1, se1.DoubleWaste * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.DoubleHalfWidth * Me.ScaleFactor / 10 + 1, se1.DoubleWaste * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -75,11 +75,11 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.mounting, reg1)
 
         ' Randbereich links
-        po = New Point(m_RoofLeft_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + startX, m_RoofTop_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + startY)
+        po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofTop_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetYTemp_cm)
         poa = po
         ' The side edge stops where the side corner begins. With lnght 6000 and WalmTH 1500,
         ' the edge covers 4500 mm and the corner covers the last 1500 mm.
-        siz = New Size(se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10, (lnght - se1.WalmTH) * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.GiebelBreite * Me.ScaleFactor / 10, (lnght - se1.WalmTH) * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -91,9 +91,9 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
 
         ' Eckbereich links unten
-        po = New Point(m_RoofLeft_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + startX, m_RoofBottom_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor_mm_Pixel / 10 + startY)
+        po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
         poa = po
-        siz = New Size(se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10, se1.WalmTH * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.GiebelBreite * Me.ScaleFactor / 10, se1.WalmTH * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -105,9 +105,9 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.mounting, reg1)
 
         ' Randbereich rechts
-        po = New Point(m_RoofRight_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10 + startX, m_RoofTop_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 + startY)
+        po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofTop_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetYTemp_cm)
         poa = po
-        siz = New Size(se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10, (lnght - se1.WalmTH) * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.GiebelBreite * Me.ScaleFactor / 10, (lnght - se1.WalmTH) * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
@@ -119,9 +119,9 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
 
         ' Eckbereich rechts unten
-        po = New Point(m_RoofRight_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10 + startX, m_RoofBottom_mm * Me.ScaleFactor_mm_Pixel / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor_mm_Pixel / 10 + startY)
+        po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
         poa = po
-        siz = New Size(se1.GiebelBreite * Me.ScaleFactor_mm_Pixel / 10, se1.WalmTH * Me.ScaleFactor_mm_Pixel / 10)
+        siz = New Size(se1.GiebelBreite * Me.ScaleFactor / 10, se1.WalmTH * Me.ScaleFactor / 10)
         rect = New Rectangle(poa, siz)
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)

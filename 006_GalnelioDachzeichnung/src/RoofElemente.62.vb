@@ -55,7 +55,7 @@ Partial Public Class RoofElemente
         prevPoint = New PointF(0, 0)
         actPoint = New PointF(0, 0)
         parentRoof.UpdateFactor(True)
-        ScaleFactor = CDec(m_ScaleFactor / parentRoof.Massstab)
+        ScaleFactor = CDec(m_ScaleFactor / parentRoof.ScaleFactor)
 
         ' For cross-ridge systems the orientation picks the edge: 226 to 315 uses the highest Y,
         ' 46 to 135 the lowest. Other orientations match neither inner branch, so both points stay

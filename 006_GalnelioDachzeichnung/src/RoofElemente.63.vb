@@ -204,7 +204,7 @@ Partial Public Class RoofElemente
                 ModulMarking = RectangleF.Empty
                 m_Marking = False
                 'werden selected hell werden unselected
-                keyControlGraphicsBoolean(Me.Graphics, parentRoof.dragingRectangle.Image, New Point(0 - parentRoof.dragingRectangle.Location.X, 0 - parentRoof.dragingRectangle.Location.Y))
+                keyControlGraphicsBoolean(Me.Graphics, parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.X, 0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
             End If
         End If
 

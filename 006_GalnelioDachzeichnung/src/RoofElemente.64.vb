@@ -29,10 +29,10 @@ Partial Public Class RoofElemente
 			End If
 
 			If Me.Dach_Modus = enumDachModus.GestellsystemEbene Then
-				If Me.SelectedRoofPoint >= 0 Then
+				If Me.m_SelectedRoofpointID >= 0 Then
 					Try
 						' Zentimeter umrechnen in Pixel
-						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.SelectedRoofPoint).X + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse), Me.SelectedRoofPoints(Me.SelectedRoofPoint).Y), True)
+						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).X + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse), Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).Y), True)
 					Catch ex As Exception
 						MessageBox.Show("DebugLog : " & ex.Message & " - Stacktrace: " & ex.StackTrace)
 					End Try
@@ -126,10 +126,10 @@ Partial Public Class RoofElemente
 			End If
 
 			If Me.Dach_Modus = enumDachModus.GestellsystemEbene Then
-				If Me.SelectedRoofPoint >= 0 Then
+				If Me.m_SelectedRoofpointID >= 0 Then
 					Try
 						' Zentimeter umrechnen in Pixel
-						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.SelectedRoofPoint).X, Me.SelectedRoofPoints(Me.SelectedRoofPoint).Y + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse)), True)
+						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).X, Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).Y + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse)), True)
 					Catch ex As Exception
 						MessageBox.Show("DebugLog : " & ex.Message & " - Stacktrace: " & ex.StackTrace)
 					End Try

@@ -43,9 +43,9 @@ Partial Public Class RoofElemente
         g.TranslateTransform(parentRoof.AutoScrollPosition.X, parentRoof.AutoScrollPosition.Y)
         ' Scales the start point from the parent's zoom to this panel's zoom around Width/2.
         ' Example: ratio 2, X = 30, Width = 400 gives 260.
-        Dim messStart As Point = New Point(CInt(MessStartpoint.X * (Me.getZoom / parentRoof.getZoom) + Me.Width / 2), CInt(MessStartpoint.Y * (Me.getZoom / parentRoof.getZoom) + Me.Width / 2))
+        Dim messStart As Point = New Point(CInt(MessStartpoint.X * (Me.ScaleFactor / parentRoof.ScaleFactor) + Me.Width / 2), CInt(MessStartpoint.Y * (Me.ScaleFactor / parentRoof.ScaleFactor) + Me.Width / 2))
 
-        Dim str As String = "X: " & cm_pro_Pixel(MessStartpoint.X - (pt.X - Me.Width / 2) / (Me.getZoom / parentRoof.getZoom)) & " cm / Y: " & cm_pro_Pixel(MessStartpoint.Y - (pt.Y - Me.Width / 2) / (Me.getZoom / parentRoof.getZoom)) & " cm"
+        Dim str As String = "X: " & cm_pro_Pixel(MessStartpoint.X - (pt.X - Me.Width / 2) / (Me.ScaleFactor / parentRoof.ScaleFactor)) & " cm / Y: " & cm_pro_Pixel(MessStartpoint.Y - (pt.Y - Me.Width / 2) / (Me.ScaleFactor / parentRoof.ScaleFactor)) & " cm"
         Dim sf As SizeF = g.MeasureString(str, Me.Font)
 
         ' If the start and end points share an axis, the box has no area, so a line is drawn

@@ -220,8 +220,8 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
     ''' </summary>
     Private Function erzeugeModulAnLocationUndPosition(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_position_LinksOben_mm As Point, ByVal p_HoeheZ_m As Decimal) As Controls.PVModul
 
-        Dim GapX_mm As Decimal = Me.ZoomFaktor
-        Dim GapY_mm As Decimal = Me.ZoomFaktor
+        Dim GapX_mm As Decimal = Me.ScaleFactor
+        Dim GapY_mm As Decimal = Me.ScaleFactor
         Dim groesseNormalHochkant_cm As Size = parentRoof.getModulGroesse(p_IstHochkant)
         Dim abstand_als_Rueckgabewert As Size
 

@@ -218,7 +218,7 @@ Partial Public Class RoofElemente
         If m_ScaleFactor > 1 Then
             m_ScaleFactor = 1
             m_zoomCounts = 0
-            Zoom(1)
+            ScaleFactor(1)
         End If
 
         If Not l_Platziert Then
@@ -248,7 +248,7 @@ Partial Public Class RoofElemente
             l_Hoehe_Multfaktor = MultFaktor
             l_ZaehlerModule = 0
 
-            If ZoomFaktor > 1 Then
+            If ScaleFactor > 1 Then
                 l_IstGezoomt = True
             Else
                 l_IstGezoomt = False

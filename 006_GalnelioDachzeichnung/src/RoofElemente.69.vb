@@ -164,11 +164,11 @@ Partial Public Class RoofElemente
             If offsetFlachdach > 0 Then
                 ' Only the height shrinks, so the offset is taken off the lower side. mm are
                 ' converted to cm and then scaled by Massstab.
-                Me.Platzierungsbereich = New RectangleF(Me.Platzierungsbereich.X, Me.Platzierungsbereich.Y, Me.Platzierungsbereich.Width, CSng(Me.Platzierungsbereich.Height - offsetFlachdach / 10 * Me.Massstab))
+                Me.Platzierungsbereich = New RectangleF(Me.Platzierungsbereich.X, Me.Platzierungsbereich.Y, Me.Platzierungsbereich.Width, CSng(Me.Platzierungsbereich.Height - offsetFlachdach / 10 * Me.ScaleFactor))
             End If
 
-            massstabX = Me.Massstab
-            massstabY = Me.Massstab
+            massstabX = Me.ScaleFactor
+            massstabY = Me.ScaleFactor
             ' The area position in cm, minus the temporary offset, is converted to drawing units.
             ' Example: X 120, offset 20, Massstab 2 gives (100) * 10 / 2 = 500.
             anfangX = (Me.Platzierungsbereich.Location.X - m_OffsetXTemp_cm) * 10 / massstabX
@@ -311,7 +311,7 @@ Partial Public Class RoofElemente
                     bereichHoehe = CDec(endeY - startY)
             End Select
 
-            If Me.Zoomfaktor > 1 Then
+            If Me.ScaleFactor > 1 Then
                 grossesBild = True
             End If
 

@@ -41,8 +41,8 @@ Partial Public Class RoofElemente
 
         RaiseEvent WaitingStatusChanged(True)
 
-        moduleSizeX = Me.Massstab
-        moduleSizeY = Me.Massstab
+        moduleSizeX = Me.ScaleFactor
+        moduleSizeY = Me.ScaleFactor
 
         ' Both free-area regions are taken once before the loop and are not recomputed after each
         ' added module.
@@ -50,7 +50,7 @@ Partial Public Class RoofElemente
         freier_Dachbereich = Me.GetRegionValidReal(0, False)
         grafik = Me.Graphics
 
-        istZoomGroesser = Me.Zoomfaktor > 1
+        istZoomGroesser = Me.ScaleFactor > 1
 
         verblechungXCm = 0
         verblechungYCm = 0
@@ -190,7 +190,7 @@ Partial Public Class RoofElemente
                 ' X is taken from positionInMM unchanged, while Y is converted from the location
                 ' as (Y − offset) × 10 / Massstab. For example, Y 120 with offset 20 at Massstab 2
                 ' gives 500.
-                Return New PointF(minX, (minY - m_OffsetYTemp_cm) * 10 / Me.Massstab)
+                Return New PointF(minX, (minY - m_OffsetYTemp_cm) * 10 / Me.ScaleFactor)
 
             ElseIf p_richtung = StartPosition.RECHTSOBEN Then
                 minYOben = Integer.MaxValue
@@ -215,7 +215,7 @@ Partial Public Class RoofElemente
                     End If
                 Next
 
-                pointX = New Point(maxXOben, CInt((minYOben - m_OffsetYTemp_cm) * 10 / Me.Massstab))
+                pointX = New Point(maxXOben, CInt((minYOben - m_OffsetYTemp_cm) * 10 / Me.ScaleFactor))
                 Return pointX
 
             ElseIf p_richtung = StartPosition.RECHTSUNTEN Then
@@ -243,7 +243,7 @@ Partial Public Class RoofElemente
 
                 ' Both coordinates here come from getLocation and are converted the same way, each
                 ' after subtracting its own offset.
-                pointXY = New Point(CInt((maxXUnten - m_OffsetXTemp_cm) * 10 / Me.Massstab), CInt((minYUnten - m_OffsetYTemp_cm) * 10 / Me.Massstab))
+                pointXY = New Point(CInt((maxXUnten - m_OffsetXTemp_cm) * 10 / Me.ScaleFactor), CInt((minYUnten - m_OffsetYTemp_cm) * 10 / Me.ScaleFactor))
                 Return pointXY
 
             End If

@@ -84,7 +84,7 @@ Partial Public Class RoofElemente
 		RaiseEvent WaitingStatusChanged(True)
 
 		'Das Bild muss nur einmal verkleinert werden
-		dachBildVerkleinert = parentRoof.Bild_Verkleinert(parentRoof.DachBild, parentRoof.BildGroesse)
+		dachBildVerkleinert = parentRoof.Bild_Verkleinert(parentRoof.RoofElemente1.pictureBoxRoof, parentRoof.BildGroesse)
 		bild = Nothing
 
 		'Der Zoom wird zurückgesetzt
@@ -176,7 +176,7 @@ Partial Public Class RoofElemente
 			End If
 
 			anzahlPlatziert = 0
-			istGezoomt = Me.ZoomFaktor > 1
+			istGezoomt = Me.ScaleFactor > 1
 			belegteRegion = Me.BelegterBereich
 			gueltigerBereich = GetRegionValidReal(0D, False)
 			resetAuswahl()

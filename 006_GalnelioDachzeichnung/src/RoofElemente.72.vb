@@ -35,7 +35,7 @@ Partial Public Class RoofElemente
         If p_stoppen Then
             ' Painting the roof background over panelDraw erases the hatched grid.
             ' AutoScrollPosition is negated because it is negative while scrolled.
-            Me.panelDraw.CreateGraphics().DrawImage(Me.parentRoof.panelRoof.BackgroundImage, New Point(-Me.parentRoof.panelRoof.AutoScrollPosition.X, -Me.parentRoof.panelRoof.AutoScrollPosition.Y))
+            Me.panelDraw.CreateGraphics().DrawImage(Me.parentRoof.RoofFrame.BackgroundImage, New Point(-Me.parentRoof.RoofFrame.AutoScrollPosition.X, -Me.parentRoof.RoofFrame.AutoScrollPosition.Y))
             Me.m_ModulRasterAktiv = False
             Me.SetMenuItemVisible("MENU_ITEM_3180", False, Nothing)
             Me.SetMenuItemVisible("MENU_ITEM_3036", True, Nothing)
@@ -65,7 +65,7 @@ Partial Public Class RoofElemente
                     Exit Sub
                 End If
             Else
-                Me.panelDraw.CreateGraphics().DrawImage(Me.parentRoof.panelRoof.BackgroundImage, New Point(-Me.parentRoof.panelRoof.AutoScrollPosition.X, -Me.parentRoof.panelRoof.AutoScrollPosition.Y))
+                Me.panelDraw.CreateGraphics().DrawImage(Me.parentRoof.RoofFrame.BackgroundImage, New Point(-Me.parentRoof.RoofFrame.AutoScrollPosition.X, -Me.parentRoof.RoofFrame.AutoScrollPosition.Y))
                 Me.SetMenuItemVisible("MENU_ITEM_3036", False, Nothing)
                 Me.SetMenuItemVisible("MENU_ITEM_3180", True, Nothing)
             End If
@@ -108,7 +108,7 @@ Partial Public Class RoofElemente
             ' cells are spaced by module size alone.
             RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, Me.m_ModulRasterBasisModul.Moduldaten, OverlapArea_Moduls_mm, -1)
 
-            Dim zoomfaktor As Single = Me.getZoomfaktor()
+            Dim zoomfaktor As Single = Me.ScaleFactor()
 
             ' The pitch is module size plus the spacing returned by the event, for example 1700 +
             ' 20 = 1720 mm. A pitch of zero makes the divisions below non-finite, and CInt then

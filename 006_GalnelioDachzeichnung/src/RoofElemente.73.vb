@@ -63,7 +63,7 @@ Partial Public Class RoofElemente
 
         ' Turns display pixels into roof centimetres by removing half the frame, the section
         ' offsets and the left shift, then dividing by zoom. The left shift applies to X only.
-        mausPosition_cm = New Point(CInt((p_AngezeigtePosition_cm.X - Me.rahmenBreite / 2.0F - m_OffsetXTemp_cm - Me.dachZeichnung.versatzLinks) / Me.zoom), CInt((p_AngezeigtePosition_cm.Y - Me.rahmenBreite / 2.0F - m_OffsetYTemp_cm) / Me.zoom))
+        mausPosition_cm = New Point(CInt((p_AngezeigtePosition_cm.X - Me.rahmenBreite / 2.0F - m_OffsetXTemp_cm - Me.dachZeichnung.versatzLinks) / Me.ScaleFactor), CInt((p_AngezeigtePosition_cm.Y - Me.rahmenBreite / 2.0F - m_OffsetYTemp_cm) / Me.ScaleFactor))
 
         If m_ModulRasterBasisModul.hochkant Then
             rasterBreite_mm = m_ModulRasterBasisModul.sizeInMM.Width + abstand.Width
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
             Exit Sub
         End If
 
-        zoomFaktor = Me.zoom
+        zoomFaktor = Me.ScaleFactor
 
         ' Zoom is pixels per centimetre, so millimetres times zoom over 10 gives pixels. For
         ' example, 1700 mm at zoom 0.5 gives 85 px.
@@ -115,7 +115,7 @@ Partial Public Class RoofElemente
         grafik = Me.CreateGraphics()
 
         ' Module details are drawn only above zoom level 1.
-        If Me.zoomStufe > 1.0F Then
+        If Me.ScaleFactor > 1.0F Then
             detailsAnzeigen = True
         Else
             detailsAnzeigen = False
@@ -213,8 +213,8 @@ Partial Public Class RoofElemente
 
         ' An existing PV configuration handles the addition first. The per-module fallback runs
         ' only when it is absent or returns False.
-        If parentRoof.dachDaten.pvConfig IsNot Nothing Then
-            anbauen = parentRoof.dachDaten.pvConfig.AddModul(p_richtung, p_anZahlAnzubauenderModule, Me)
+        If parentRoof.DatenZeichnung.pvConfig IsNot Nothing Then
+            anbauen = parentRoof.DatenZeichnung.pvConfig.AddModul(p_richtung, p_anZahlAnzubauenderModule, Me)
         End If
 
         If Not anbauen Then
@@ -285,7 +285,7 @@ Partial Public Class RoofElemente
 
         ' Metal roofs use the profile width and the BLECHDACH type regardless of the roof's
         ' construction type.
-        If parentRoof.dachDaten.istBlechdach Then
+        If parentRoof.DatenZeichnung.istBlechdach Then
             height = Me.blechdachProfil.breite
             dachTyp = Galnelio.Typ.Dachkonstruktion.BLECHDACH
         End If
@@ -293,9 +293,9 @@ Partial Public Class RoofElemente
         ' Purlins run across the full roof width at the mouse height, measured from Origin_cm.Y.
         ' All other types run over the full roof height at the mouse X.
         If dachTyp.Equals(Galnelio.Typ.Dachkonstruktion.PFETTENDACH) Then
-            Me.m_ListeDachkonstruktion.Add(New Dachkonstruktion(m_ListeDachkonstruktion(m_ListeDachkonstruktion.Count - 1).id + 1, New PointF(0, Origin_cm.Y - m_MousePositionOnRoof.Y / Me.zoom), Me.zoom, Me, New SizeF(parentRoof.dachGroesse.Width, height), dachTyp))
+            Me.m_ListeDachkonstruktion.Add(New Dachkonstruktion(m_ListeDachkonstruktion(m_ListeDachkonstruktion.Count - 1).id + 1, New PointF(0, Origin_cm.Y - m_MousePositionOnRoof.Y / Me.ScaleFactor), Me.ScaleFactor, Me, New SizeF(parentRoof.dachGroesse.Width, height), dachTyp))
         Else
-            Me.m_ListeDachkonstruktion.Add(New Dachkonstruktion(m_ListeDachkonstruktion(m_ListeDachkonstruktion.Count - 1).id + 1, New PointF(m_MousePositionOnRoof.X / Me.zoom, 0), Me.zoom, Me, New SizeF(height, parentRoof.dachGroesse.Height), dachTyp))
+            Me.m_ListeDachkonstruktion.Add(New Dachkonstruktion(m_ListeDachkonstruktion(m_ListeDachkonstruktion.Count - 1).id + 1, New PointF(m_MousePositionOnRoof.X / Me.ScaleFactor, 0), Me.ScaleFactor, Me, New SizeF(height, parentRoof.dachGroesse.Height), dachTyp))
         End If
 
         Me.Invalidate(True)

@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
     Public Function getAbstandWegVonDerAnschlussDoseMalFactor() As Decimal
         ' Converts the fixed distance of 10 into parent-roof units, e.g. 10 * 2 / 4 = 5 when
         ' this panel's scale is 2 and the roof's is 4.
-        Return 10.0F * m_ScaleFactor / parentRoof.getScaleFactor
+        Return 10.0F * m_ScaleFactor / parentRoof.ScaleFactor
     End Function
 
 

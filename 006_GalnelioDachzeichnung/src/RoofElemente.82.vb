@@ -31,12 +31,12 @@ Partial Public Class RoofElemente
 
         ' Converts module coordinates into drawing coordinates. Every X/Y built from Location
         ' below uses the pattern value / 10 * skalierungsfaktor + Offset.
-        skalierungsfaktor = m_ScaleFactor / parentRoof.ScaleFactorRoofPlan
+        skalierungsfaktor = m_ScaleFactor / parentRoof.ScaleFactor
         listePoints = New List(Of PointF)
 
         'Höhe der Verbindungslinie an Modul 1 und Modul 2
-        y1 = CDec((p_Modul1.Location.Y + 10) / 10 * skalierungsfaktor + OffsetY)
-        y2 = CDec((p_Modul2.Location.Y + 10) / 10 * skalierungsfaktor + OffsetY)
+        y1 = CDec((p_Modul1.Location.Y + 10) / 10 * skalierungsfaktor + m_OffsetYTemp_cm)
+        y2 = CDec((p_Modul2.Location.Y + 10) / 10 * skalierungsfaktor + m_OffsetYTemp_cm)
 
         'Verläuft bereits ein Kabel auf dieser Höhe, wird die Linie versetzt
         For Each vorhandenesKabel As Kabel In listeKabel
@@ -51,16 +51,16 @@ Partial Public Class RoofElemente
                     ' The direction of the shift depends only on the modules' grid columns. If
                     ' module 1 is at or right of module 2, the line moves up, otherwise down.
                     If p_Modul1.PositionImRaster.X >= p_Modul2.PositionImRaster.X Then
-                        y1 = CDec(y1 - KabelAbstand * 0.5)
+                        y1 = CDec(y1 - KabelAbstand_cm * 0.5)
                     Else
-                        y1 = CDec(y1 + KabelAbstand * 0.5)
+                        y1 = CDec(y1 + KabelAbstand_cm * 0.5)
                     End If
                 End If
                 If Math.Abs(CSng(y2) - punkt.Y) <= 1 Then
                     If p_Modul1.PositionImRaster.X >= p_Modul2.PositionImRaster.X Then
-                        y2 = CDec(y2 - KabelAbstand * 0.5)
+                        y2 = CDec(y2 - KabelAbstand_cm * 0.5)
                     Else
-                        y2 = CDec(y2 + KabelAbstand * 0.5)
+                        y2 = CDec(y2 + KabelAbstand_cm * 0.5)
                     End If
                 End If
             Next
@@ -80,33 +80,33 @@ Partial Public Class RoofElemente
                     ' With the arc option, the cable first steps left by KabelAbstand, then
                     ' runs vertically to y1, then horizontally to box 2's X.
                     If p_istBogenUntenOderRechts Then
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand_cm), CSng(y1)))
                         listePoints.Add(New PointF(p_AnschlussDoseModul2.AnschlussPunkt.X, CSng(y1)))
                     Else
-                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
+                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
                         If p_AnschlussDoseModul1.PositionImRaster.Y >= p_AnschlussDoseModul2.PositionImRaster.Y Then
                             ' X is module 1's right edge minus half KabelAbstand. Example:
                             ' Location.X = 1000, Width = 1650, skalierungsfaktor = 1, OffsetX
                             ' = 0, KabelAbstand = 4 gives 2650 / 10 - 2 = 263.
-                            listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
-                            listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                            listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
+                            listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                         Else
                             ' Box 2 lies in a higher grid row here, so one horizontal run at
                             ' the offset height reaches its X. The final point then closes the
                             ' vertical part.
-                            listePoints.Add(New PointF(p_AnschlussDoseModul2.AnschlussPunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
+                            listePoints.Add(New PointF(p_AnschlussDoseModul2.AnschlussPunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
                         End If
                     End If
                 Else
                     If p_istBogenUntenOderRechts Then
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X - KabelAbstand_cm), CSng(y1)))
                         listePoints.Add(New PointF(p_AnschlussDoseModul2.AnschlussPunkt.X, CSng(y1)))
                     Else
-                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), CSng(y1)))
+                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), CSng(y1)))
                         listePoints.Add(New PointF(p_AnschlussDoseModul2.AnschlussPunkt.X, CSng(y1)))
                     End If
                 End If
@@ -114,13 +114,13 @@ Partial Public Class RoofElemente
                 If p_AnschlussDoseModul1.PositionImRaster.X <= p_AnschlussDoseModul2.PositionImRaster.X Then
                     ' X is 10 units inside module 2's left edge, so the vertical run stays on
                     ' module 2.
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                 Else
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), CSng(y1)))
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(y1)))
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), CSng(y1)))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(y1)))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                 End If
             End If
 
@@ -128,7 +128,7 @@ Partial Public Class RoofElemente
 
             ' Appending to listeKabel makes this route's heights visible to the overlap check
             ' of later calls.
-            kabel1 = New Kabel(layoutUC, listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + OffsetY), CDec(m_ScaleFactor / parentRoof.ScaleFactorRoofPlan), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+            kabel1 = New Kabel(layoutUC, listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
             listeKabel.Add(kabel1)
             ' Both boxes reference the same Spannungstraeger, so box 1's outgoing and box 2's
             ' incoming cable stay one object.
@@ -146,14 +146,14 @@ Partial Public Class RoofElemente
                 If p_AnschlussDoseModul1.PositionImRaster.Y <= p_AnschlussDoseModul2.PositionImRaster.Y Then
                     ' The cable drops half KabelAbstand below box 1 before turning toward
                     ' module 2.
-                    listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand / 2)))
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand / 2)))
-                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                    listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm / 2)))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm / 2)))
+                    listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                 Else
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), CSng(y1)))
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand / 2), CSng(y1)))
-                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand / 2), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), CSng(y1)))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm / 2), CSng(y1)))
+                    listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm / 2), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                 End If
             Else
                 If p_AnschlussDoseModul1.PositionImRaster.X <= p_AnschlussDoseModul2.PositionImRaster.X Then
@@ -164,43 +164,43 @@ Partial Public Class RoofElemente
                     ' = 980 > 300, so it detours. Otherwise the modules are neighbours and one
                     ' vertical run inside module 2 is enough.
                     If Math.Abs(p_AnschlussDoseModul1.PositionImRaster.Y - p_AnschlussDoseModul2.PositionImRaster.Y) <= 30 Then
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), CSng(y1)))
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(y1)))
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), CSng(y1)))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                     ElseIf Math.Abs(Math.Abs(p_AnschlussDoseModul1.PositionInMM.X - p_AnschlussDoseModul2.PositionInMM.X) - (p_Modul1.sizeInMM.Width + p_Modul1.AbstandInMM.Width)) > 300 Then
                         'Module liegen nicht direkt nebeneinander
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + OffsetX - KabelAbstand / 2), CSng(y1)))
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(y1)))
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + p_Modul1.sizeInMM.Width) / 10 * skalierungsfaktor + m_OffsetXTemp_cm - KabelAbstand_cm / 2), CSng(y1)))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.Mittelpunkt.Y))
                     Else
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul2.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                     End If
                 Else
                     ' With the arc option, the cable goes right of box 1 and approaches box 2
                     ' from KabelAbstand left of its connection point.
                     If p_istBogenUntenOderRechts Then
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), p_AnschlussDoseModul1.Mittelpunkt.Y))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand), CSng(y1)))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand), CSng(y1)))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), p_AnschlussDoseModul1.Mittelpunkt.Y))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul1.Mittelpunkt.X + KabelAbstand_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                     Else
-                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
+                        listePoints.Add(New PointF(p_AnschlussDoseModul1.Mittelpunkt.X, CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
                         ' Without the arc, the vertical run sits 10 units inside module 1's
                         ' left edge, below the box.
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand)))
-                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + 10) / 10 * skalierungsfaktor + OffsetX), CSng(y1)))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand), CSng(y1)))
-                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand), p_AnschlussDoseModul2.AnschlussPunkt.Y))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(p_AnschlussDoseModul1.Mittelpunkt.Y + KabelAbstand_cm)))
+                        listePoints.Add(New PointF(CSng((p_Modul1.Location.X + 10) / 10 * skalierungsfaktor + m_OffsetXTemp_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm), CSng(y1)))
+                        listePoints.Add(New PointF(CSng(p_AnschlussDoseModul2.AnschlussPunkt.X - KabelAbstand_cm), p_AnschlussDoseModul2.AnschlussPunkt.Y))
                     End If
                 End If
             End If
 
             listePoints.Add(p_AnschlussDoseModul2.AnschlussPunkt)
 
-            kabel2 = New Kabel(layoutUC, listePoints, Me, CDec(EmpiricalWidth / 2 + OffsetX), CDec(EmpiricalWidth / 2 + OffsetY), CDec(m_ScaleFactor / parentRoof.ScaleFactorRoofPlan), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+            kabel2 = New Kabel(layoutUC, listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
             listeKabel.Add(kabel2)
             p_AnschlussDoseModul1.KabelAbgehend = kabel2.Spannungstraeger
             p_AnschlussDoseModul2.KabelAnkommend = kabel2.Spannungstraeger

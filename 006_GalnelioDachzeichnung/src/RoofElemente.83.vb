@@ -45,8 +45,8 @@ Partial Public Class RoofElemente
 				pointsKabelRechts.Add(p_AnschlussDoseModul1.PunktMinusPol)
 				' Four points: out from box 1 by KabelAbstand, along the row to box 2's level, and
 				' back in. Example: pole X 200 with KabelAbstand 10 runs the cable at X 210.
-				pointsKabelRechts.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
-				pointsKabelRechts.Add(New PointF(X:=p_AnschlussDoseModul2.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul2.PunktMinusPol.Y))
+				pointsKabelRechts.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
+				pointsKabelRechts.Add(New PointF(X:=p_AnschlussDoseModul2.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul2.PunktMinusPol.Y))
 				pointsKabelRechts.Add(p_AnschlussDoseModul2.PunktMinusPol)
 
 				' parentRoof must be set before this call, because its ScaleFactor is read for the
@@ -62,8 +62,8 @@ Partial Public Class RoofElemente
 			' KabelAbstand to the left of them.
 			pointsKabelLinks = New List(Of PointF)
 			pointsKabelLinks.Add(p_AnschlussDoseModul1.PunktPlusPol)
-			pointsKabelLinks.Add(New PointF(X:=p_AnschlussDoseModul1.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktPlusPol.Y))
-			pointsKabelLinks.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
+			pointsKabelLinks.Add(New PointF(X:=p_AnschlussDoseModul1.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktPlusPol.Y))
+			pointsKabelLinks.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
 			pointsKabelLinks.Add(p_AnschlussDoseModul2.PunktPlusPol)
 
 			kabelLinks = New Kabel(Me.ScaleFactor, pointsKabelLinks, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
@@ -89,18 +89,18 @@ Partial Public Class RoofElemente
 		' downward.
 		If p_AnschlussDoseModul1.MittelPunkt.Y < p_AnschlussDoseModul2.MittelPunkt.Y Then
 			pointsKabel.Add(p_AnschlussDoseModul1.PunktMinusPol)
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
 			' The cross run lies halfway between the boxes. Example: minus pole Y 100 and spacing
 			' 40 give Y 120.
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + p_abstandzwischenAnschlussDosen / 2))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + p_abstandzwischenAnschlussDosen / 2))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul2.PunktMinusPol.Y))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + p_abstandzwischenAnschlussDosen / 2))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + p_abstandzwischenAnschlussDosen / 2))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul2.PunktMinusPol.Y))
 			pointsKabel.Add(p_AnschlussDoseModul2.PunktPlusPol)
 			formDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenRechts
 		Else
 			pointsKabel.Add(p_AnschlussDoseModul1.PunktMinusPol)
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - p_abstandzwischenAnschlussDosen / 2))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - p_abstandzwischenAnschlussDosen / 2))
 			' This route goes straight to box 2's plus pole X with no KabelAbstand offset, so it
 			' has five points.
 			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - p_abstandzwischenAnschlussDosen / 2))
@@ -129,19 +129,19 @@ Partial Public Class RoofElemente
 		' Clearance for the turn: box height plus KabelAbstand when box 1 is higher, else a third
 		' of the spacing. Example: spacing 60 gives 20.
 		If p_AnschlussDoseModul1.Location.Y < p_AnschlussDoseModul2.Location.Y Then
-			bogenAbstand = p_AnschlussDoseModul1.DosenGroesse.Height + Me.KabelAbstand
+			bogenAbstand = p_AnschlussDoseModul1.DosenGroesse.Height + Me.KabelAbstand_cm
 		Else
 			bogenAbstand = p_abstandzwischenAnschlussDosen / 3
 		End If
 
 		If p_istBogenUnten Then
 			pointsKabel.Add(p_AnschlussDoseModul1.PunktMinusPol)
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - bogenAbstand))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X + Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - bogenAbstand))
 
 			If p_AnschlussDoseModul1.Location.Y < p_AnschlussDoseModul2.Location.Y Then
-				pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - bogenAbstand))
-				pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
+				pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - bogenAbstand))
+				pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
 				formDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenLinks
 			Else
 				pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y - bogenAbstand))
@@ -153,9 +153,9 @@ Partial Public Class RoofElemente
 			' Drops KabelAbstand below the minus pole, then runs left past box 2. Example: width
 			' 30 and KabelAbstand 5 put the run 40 left of the pole.
 			pointsKabel.Add(p_AnschlussDoseModul1.PunktMinusPol)
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + Me.KabelAbstand))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X - p_AnschlussDoseModul2.DosenGroesse.Width - Me.KabelAbstand * 2, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + Me.KabelAbstand))
-			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X - p_AnschlussDoseModul2.DosenGroesse.Width - Me.KabelAbstand * 2, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + Me.KabelAbstand_cm))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X - p_AnschlussDoseModul2.DosenGroesse.Width - Me.KabelAbstand_cm * 2, Y:=p_AnschlussDoseModul1.PunktMinusPol.Y + Me.KabelAbstand_cm))
+			pointsKabel.Add(New PointF(X:=p_AnschlussDoseModul1.PunktMinusPol.X - p_AnschlussDoseModul2.DosenGroesse.Width - Me.KabelAbstand_cm * 2, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
 			pointsKabel.Add(p_AnschlussDoseModul2.PunktPlusPol)
 			formDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenLinks
 		End If

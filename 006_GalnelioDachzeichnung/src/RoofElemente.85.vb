@@ -45,9 +45,9 @@ Partial Public Class RoofElemente
             PointsPlusPol.Add(p_AnschlussDoseModul1.getMinusPolPunkt())
             ' The cable steps sideways by KabelAbstand first, so the rising leg runs beside
             ' the box instead of through it.
-            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand),
+            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand_cm),
                                          p_AnschlussDoseModul1.getMinusPolPunkt().Y))
-            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand),
+            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand_cm),
                                          CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - mitte)))
             PointsPlusPol.Add(New PointF(p_AnschlussDoseModul2.getPlusPolPunkt().X,
                                          CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - mitte)))
@@ -63,9 +63,9 @@ Partial Public Class RoofElemente
             PointsPlusPol.Add(p_AnschlussDoseModul1.getMinusPolPunkt())
             PointsPlusPol.Add(New PointF(p_AnschlussDoseModul1.getMinusPolPunkt().X,
                                          CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + mitte)))
-            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getPlusPolPunkt().X - KabelAbstand),
+            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getPlusPolPunkt().X - KabelAbstand_cm),
                                          CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + mitte)))
-            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getPlusPolPunkt().X - KabelAbstand),
+            PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getPlusPolPunkt().X - KabelAbstand_cm),
                                          p_AnschlussDoseModul2.getPlusPolPunkt().Y))
             PointsPlusPol.Add(p_AnschlussDoseModul2.getPlusPolPunkt())
 
@@ -128,9 +128,9 @@ Partial Public Class RoofElemente
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - mitte),
                                              p_AnschlussDoseModul1.getMinusPolPunkt().Y))
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - mitte),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 2)))
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 2)))
                 PointsPlusPol.Add(New PointF(p_AnschlussDoseModul2.getPlusPolPunkt().X,
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 2)))
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 2)))
                 PointsPlusPol.Add(p_AnschlussDoseModul2.getPlusPolPunkt())
 
                 art = enumFormDesKabels.BogenObenNachUntenRechts
@@ -142,14 +142,14 @@ Partial Public Class RoofElemente
                 ' minus pole before turning to the plus-pole height.
                 PointsPlusPol.Add(p_AnschlussDoseModul1.getMinusPolPunkt())
                 PointsPlusPol.Add(New PointF(p_AnschlussDoseModul1.getMinusPolPunkt().X,
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand)))
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand * 3),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand)))
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand * 3),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 3)))
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getMinusPolPunkt().X - KabelAbstand),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 3)))
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getMinusPolPunkt().X - KabelAbstand),
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand_cm)))
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand_cm * 3),
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand_cm)))
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + KabelAbstand_cm * 3),
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 3)))
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getMinusPolPunkt().X - KabelAbstand_cm),
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 3)))
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul2.getMinusPolPunkt().X - KabelAbstand_cm),
                                              p_AnschlussDoseModul2.getPlusPolPunkt().Y))
                 PointsPlusPol.Add(p_AnschlussDoseModul2.getPlusPolPunkt())
 
@@ -166,12 +166,12 @@ Partial Public Class RoofElemente
                 PointsPlusPol.Add(p_AnschlussDoseModul1.getMinusPolPunkt())
                 ' The cable leaves leftward by KabelAbstand and rises 3 KabelAbstand before
                 ' crossing, so the crossing runs above the row.
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - KabelAbstand),
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - KabelAbstand_cm),
                                              p_AnschlussDoseModul1.getMinusPolPunkt().Y))
-                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - KabelAbstand),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 3)))
+                PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X - KabelAbstand_cm),
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 3)))
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + mitte),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand * 3)))
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y - KabelAbstand_cm * 3)))
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + mitte),
                                              p_AnschlussDoseModul2.getPlusPolPunkt().Y))
                 PointsPlusPol.Add(p_AnschlussDoseModul2.getPlusPolPunkt())
@@ -182,9 +182,9 @@ Partial Public Class RoofElemente
 
                 PointsPlusPol.Add(p_AnschlussDoseModul1.getMinusPolPunkt())
                 PointsPlusPol.Add(New PointF(p_AnschlussDoseModul1.getMinusPolPunkt().X,
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand)))
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand_cm)))
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + mitte),
-                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand)))
+                                             CSng(p_AnschlussDoseModul1.getMinusPolPunkt().Y + KabelAbstand_cm)))
                 PointsPlusPol.Add(New PointF(CSng(p_AnschlussDoseModul1.getMinusPolPunkt().X + mitte),
                                              p_AnschlussDoseModul2.getPlusPolPunkt().Y))
                 PointsPlusPol.Add(p_AnschlussDoseModul2.getPlusPolPunkt())

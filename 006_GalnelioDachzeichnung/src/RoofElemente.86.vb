@@ -30,37 +30,37 @@ Partial Public Class RoofElemente
 
         If p_istBogenRechts Then
             neueKabelListe.Add(p_AnschlussDoseModul1.PositionPlusPol)
-            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X + Me.m_Kabelabstand), p_AnschlussDoseModul1.PositionPlusPol.Y)
+            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X + Me.KabelAbstand_cm), p_AnschlussDoseModul1.PositionPlusPol.Y)
             neueKabelListe.Add(neuerKabelPunkt)
             ' Smaller Y is higher on screen. The cable rises by the box height plus one spacing,
             ' so the horizontal run passes above the first box.
-            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X + Me.m_Kabelabstand), p_AnschlussDoseModul1.PositionPlusPol.Y - p_AnschlussDoseModul1.Size.Height - CSng(Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X + Me.KabelAbstand_cm), p_AnschlussDoseModul1.PositionPlusPol.Y - p_AnschlussDoseModul1.Size.Height - CSng(Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
-            neuerKabelPunkt = New PointF(p_AnschlussDoseModul2.PositionMinusPol.X, p_AnschlussDoseModul1.PositionPlusPol.Y - p_AnschlussDoseModul1.Size.Height - CSng(Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(p_AnschlussDoseModul2.PositionMinusPol.X, p_AnschlussDoseModul1.PositionPlusPol.Y - p_AnschlussDoseModul1.Size.Height - CSng(Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
             neueKabelListe.Add(p_AnschlussDoseModul2.PositionMinusPol)
             form = enumFormDesKabels.BogenNachOben
         ElseIf p_AnschlussDoseModul1.Location.X > p_AnschlussDoseModul2.Location.X Then
             neueKabelListe.Add(p_AnschlussDoseModul1.PositionPlusPol)
-            neuerKabelPunkt = New PointF(p_AnschlussDoseModul1.PositionPlusPol.X, CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(p_AnschlussDoseModul1.PositionPlusPol.X, CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
             ' The detour sits a fixed three spacings to the left of the plus pole, whatever the
             ' distance between the modules.
-            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - Me.m_Kabelabstand * 3), CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - Me.KabelAbstand_cm * 3), CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
             ' The cable comes back down to one spacing below the target minus pole, then runs
             ' across and up into it.
-            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - Me.m_Kabelabstand * 3), CSng(p_AnschlussDoseModul2.PositionMinusPol.Y + Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - Me.KabelAbstand_cm * 3), CSng(p_AnschlussDoseModul2.PositionMinusPol.Y + Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
-            neuerKabelPunkt = New PointF(p_AnschlussDoseModul2.PositionMinusPol.X, CSng(p_AnschlussDoseModul2.PositionMinusPol.Y + Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(p_AnschlussDoseModul2.PositionMinusPol.X, CSng(p_AnschlussDoseModul2.PositionMinusPol.Y + Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
             neueKabelListe.Add(p_AnschlussDoseModul2.PositionMinusPol)
             form = enumFormDesKabels.BogenNachUnten
         Else
             neueKabelListe.Add(p_AnschlussDoseModul1.PositionPlusPol)
-            neuerKabelPunkt = New PointF(p_AnschlussDoseModul1.PositionPlusPol.X, CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(p_AnschlussDoseModul1.PositionPlusPol.X, CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
-            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - versatz), CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.m_Kabelabstand))
+            neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - versatz), CSng(p_AnschlussDoseModul1.PositionPlusPol.Y - Me.KabelAbstand_cm))
             neueKabelListe.Add(neuerKabelPunkt)
             neuerKabelPunkt = New PointF(CSng(p_AnschlussDoseModul1.PositionPlusPol.X - versatz), p_AnschlussDoseModul2.PositionMinusPol.Y)
             neueKabelListe.Add(neuerKabelPunkt)
@@ -70,7 +70,7 @@ Partial Public Class RoofElemente
 
         ' The scale passed to the cable is this panel's factor relative to the roof's display
         ' factor.
-        neuesKabel = New Controls.Kabel(Me.Parent, neueKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.displayScaleFactor, p_AnlegeArtDesKabels, form)
+        neuesKabel = New Controls.Kabel(Me.Parent, neueKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, form)
         Me.listeKabel.Add(neuesKabel)
         ' The cable name is stored on exactly the two poles it joins.
         p_AnschlussDoseModul1.KabelPlusPol = neuesKabel.Name
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
             ' and does not follow m_Kabelabstand.
             anfangsKabelListe.Add(New PointF(anfangsPunkt.X, CSng(anfangsPunkt.Y - 2.5)))
             anfangsKabelListe.Add(New PointF(anfangsPunkt.X, CSng(anfangsPunkt.Y + 2.5)))
-            anfangsKabel = New Controls.Kabel(Me.Parent, anfangsKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.displayScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelAnfang)
+            anfangsKabel = New Controls.Kabel(Me.Parent, anfangsKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelAnfang)
             listeKabel.Add(anfangsKabel)
             p_AnschlussDose.KabelMinusPol = anfangsKabel.Name
         ElseIf Not p_AnschlussDose.PlusPolBelegt Then
@@ -107,7 +107,7 @@ Partial Public Class RoofElemente
             endKabelListe.Add(endPunkt)
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y - 2.5)))
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y + 2.5)))
-            endKabel = New Controls.Kabel(Me.Parent, endKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.displayScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelEnde)
+            endKabel = New Controls.Kabel(Me.Parent, endKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelEnde)
             listeKabel.Add(endKabel)
             p_AnschlussDose.KabelPlusPol = endKabel.Name
         End If
@@ -128,20 +128,20 @@ Partial Public Class RoofElemente
         ' down and the crossbar is horizontal. For example, a spacing of 10 gives a stub of 10 and
         ' a bar from -5 to +5.
         If p_ModuleHochkant Then
-            kabelPunkt = New PointF(CSng(p_AnschlussDose.PositionMinusPol.X + Me.m_Kabelabstand), p_AnschlussDose.PositionMinusPol.Y)
+            kabelPunkt = New PointF(CSng(p_AnschlussDose.PositionMinusPol.X + Me.KabelAbstand_cm), p_AnschlussDose.PositionMinusPol.Y)
             kabelListe.Add(p_AnschlussDose.PositionMinusPol)
             kabelListe.Add(kabelPunkt)
-            kabelListe.Add(New PointF(kabelPunkt.X, kabelPunkt.Y - CSng(Me.m_Kabelabstand / 2)))
-            kabelListe.Add(New PointF(kabelPunkt.X, kabelPunkt.Y + CSng(Me.m_Kabelabstand / 2)))
+            kabelListe.Add(New PointF(kabelPunkt.X, kabelPunkt.Y - CSng(Me.KabelAbstand_cm / 2)))
+            kabelListe.Add(New PointF(kabelPunkt.X, kabelPunkt.Y + CSng(Me.KabelAbstand_cm / 2)))
         Else
-            kabelPunkt = New PointF(p_AnschlussDose.PositionMinusPol.X, CSng(p_AnschlussDose.PositionMinusPol.Y + Me.m_Kabelabstand))
+            kabelPunkt = New PointF(p_AnschlussDose.PositionMinusPol.X, CSng(p_AnschlussDose.PositionMinusPol.Y + Me.KabelAbstand_cm))
             kabelListe.Add(p_AnschlussDose.PositionMinusPol)
             kabelListe.Add(kabelPunkt)
-            kabelListe.Add(New PointF(kabelPunkt.X - CSng(Me.m_Kabelabstand / 2), kabelPunkt.Y))
-            kabelListe.Add(New PointF(kabelPunkt.X + CSng(Me.m_Kabelabstand / 2), kabelPunkt.Y))
+            kabelListe.Add(New PointF(kabelPunkt.X - CSng(Me.KabelAbstand_cm / 2), kabelPunkt.Y))
+            kabelListe.Add(New PointF(kabelPunkt.X + CSng(Me.KabelAbstand_cm / 2), kabelPunkt.Y))
         End If
 
-        anfangsKabel = New Controls.Kabel(Me.Parent, kabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.displayScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelAnfang)
+        anfangsKabel = New Controls.Kabel(Me.Parent, kabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelAnfang)
         listeKabel.Add(anfangsKabel)
         ' Only the minus pole is marked as holding this cable.
         p_AnschlussDose.KabelMinusPol = anfangsKabel.Name

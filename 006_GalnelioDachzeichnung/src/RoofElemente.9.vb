@@ -137,57 +137,57 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Property AbstandDachkonstruktion_cm As Single
         Get
-            Return parentRoof.Daten.AbstandDachkonstruktion_cm
+            Return parentRoof.DatenZeichnung.AbstandDachkonstruktion_cm
         End Get
         Set(ByVal Value As Single)
-            parentRoof.Daten.AbstandDachkonstruktion_cm = Value
+            parentRoof.DatenZeichnung.AbstandDachkonstruktion_cm = Value
         End Set
     End Property
 
 
     Public Property AbstandErsteDachkonstruktion_cm As Double
         Get
-            Return parentRoof.Daten.AbstandErsteDachkonstruktion_cm
+            Return parentRoof.DatenZeichnung.AbstandErsteDachkonstruktion_cm
         End Get
         Set(ByVal Value As Double)
-            parentRoof.Daten.AbstandErsteDachkonstruktion_cm = Value
+            parentRoof.DatenZeichnung.AbstandErsteDachkonstruktion_cm = Value
         End Set
     End Property
 
     Public Property BreiteDachkonstruktion_cm As Double
         Get
-            Return parentRoof.Daten.BreiteDachkonstruktion_cm
+            Return parentRoof.DatenZeichnung.BreiteDachkonstruktion_cm
         End Get
         Set(ByVal Value As Double)
-            parentRoof.Daten.BreiteDachkonstruktion_cm = Value
+            parentRoof.DatenZeichnung.BreiteDachkonstruktion_cm = Value
         End Set
     End Property
 
 
     Public Property AbstandErsteHochSicke_cm As Decimal
         Get
-            Return parentRoof.Daten.AbstandErsteHochSicke_cm
+            Return parentRoof.DatenZeichnung.AbstandErsteHochSicke_cm
         End Get
         Set(ByVal Value As Decimal)
-            parentRoof.Daten.AbstandErsteHochSicke_cm = Value
+            parentRoof.DatenZeichnung.AbstandErsteHochSicke_cm = Value
         End Set
     End Property
 
     Public Property BreiteHochSicke_cm As Decimal
         Get
-            Return parentRoof.Daten.BreiteHochSicke_cm
+            Return parentRoof.DatenZeichnung.BreiteHochSicke_cm
         End Get
         Set(ByVal Value As Decimal)
-            parentRoof.Daten.BreiteHochSicke_cm = Value
+            parentRoof.DatenZeichnung.BreiteHochSicke_cm = Value
         End Set
     End Property
 
     Public Property AbstandHochSicken_cm As Decimal
         Get
-            Return parentRoof.Daten.AbstandHochSicken_cm
+            Return parentRoof.DatenZeichnung.AbstandHochSicken_cm
         End Get
         Set(ByVal Value As Decimal)
-            parentRoof.Daten.AbstandHochSicken_cm = Value
+            parentRoof.DatenZeichnung.AbstandHochSicken_cm = Value
         End Set
     End Property
 
@@ -198,42 +198,42 @@ Partial Public Class RoofElemente
     Public Property RandLinks_cm As Single
         Get
             If DIRECTMODE Then Return 0
-            Return CType(parentRoof.Daten.RandLinks_m * 100, Single)
+            Return CType(parentRoof.DatenZeichnung.RandLinks_m * 100, Single)
         End Get
         Set(ByVal Value As Single)
             ' The value is converted from centimetres to metres, so 25 is stored as 0.25.
             ' UPDATEAnzahlKonstruktion then runs so the count follows the new margin.
-            parentRoof.Daten.RandLinks_m = Value / 100
+            parentRoof.DatenZeichnung.RandLinks_m = Value / 100
             Me.UPDATEAnzahlKonstruktion()
         End Set
     End Property
     Public Property RandRechts_cm As Single
         Get
             If DIRECTMODE Then Return 0
-            Return CType(parentRoof.Daten.RandRechts_m * 100, Single)
+            Return CType(parentRoof.DatenZeichnung.RandRechts_m * 100, Single)
         End Get
         Set(ByVal Value As Single)
-            parentRoof.Daten.RandRechts_m = Value / 100
+            parentRoof.DatenZeichnung.RandRechts_m = Value / 100
             UPDATEAnzahlKonstruktion()
         End Set
     End Property
     Public Property RandOben_cm() As Single
         Get
             If DIRECTMODE Then Return 0
-            Return CType(parentRoof.Daten.RandOben_m * 100, Single)
+            Return CType(parentRoof.DatenZeichnung.RandOben_m * 100, Single)
         End Get
         Set(ByVal Value As Single)
-            parentRoof.Daten.RandOben_m = Value / 100
+            parentRoof.DatenZeichnung.RandOben_m = Value / 100
             UPDATEAnzahlKonstruktion()
         End Set
     End Property
     Public Property RandUnten_cm As Single
         Get
             If DIRECTMODE Then Return 0
-            Return CType(parentRoof.Daten.RandUnten_m * 100, Single)
+            Return CType(parentRoof.DatenZeichnung.RandUnten_m * 100, Single)
         End Get
         Set(ByVal Value As Single)
-            parentRoof.Daten.RandUnten_m = Value / 100
+            parentRoof.DatenZeichnung.RandUnten_m = Value / 100
             UPDATEAnzahlKonstruktion()
         End Set
     End Property

@@ -227,7 +227,7 @@ Partial Public Class RoofElemente
 
                 ' The same offset and scale arguments are passed in every waypoint call below;
                 ' keep them in step.
-                getSelectedRaceway = New Controls.Kabel(strangRef, l_listeWaypoints, Me, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.scaleFactorDach), enumAnlegeArtDesKabels.Benutzerdefiniert, enumFormDesKabels.Sonderform)
+                getSelectedRaceway = New Controls.Kabel(strangRef, l_listeWaypoints, Me, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor), enumAnlegeArtDesKabels.Benutzerdefiniert, enumFormDesKabels.Sonderform)
 
                 ' Links the box to the unsaved cable so that a cancel can find it again by
                 ' cable number.
@@ -249,7 +249,7 @@ Partial Public Class RoofElemente
         ' is taken as it is.
         If l_letzterPunktDesKabelVorNeuemWaypoint.X = l_PointLocation.X OrElse l_letzterPunktDesKabelVorNeuemWaypoint.Y = l_PointLocation.Y Then
 
-            getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_PointLocation, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.scaleFactorDach))
+            getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_PointLocation, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor))
 
         Else
 
@@ -261,18 +261,18 @@ Partial Public Class RoofElemente
             If l_DeltaX_cm > l_DeltaY_cm Then
 
                 l_punktNeu = New PointF(l_PointLocation.X, l_letzterPunktDesKabelVorNeuemWaypoint.Y)
-                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.scaleFactorDach))
+                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor))
 
             ElseIf l_DeltaY_cm > l_DeltaX_cm Then
 
                 l_punktNeu = New PointF(l_letzterPunktDesKabelVorNeuemWaypoint.X, l_PointLocation.Y)
-                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.scaleFactorDach))
+                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor))
 
             Else
 
                 ' On a tie (dx = dy), the segment is made vertical, as in the branch above.
                 l_punktNeu = New PointF(l_letzterPunktDesKabelVorNeuemWaypoint.X, l_PointLocation.Y)
-                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.scaleFactorDach))
+                getSelectedRaceway.PointFinWaypoint_cmME_bearbeitung(l_punktNeu, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor))
 
             End If
 

@@ -51,7 +51,7 @@ Partial Public Class RoofElemente
         ' segment is added.
         If AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X = m_AnschlussDoseUnterMaus.Location.X AndAlso _
            AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y = m_AnschlussDoseUnterMaus.Location.Y Then
-            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
         Else
             Dim abstand_X_KabelEndeAnAnschlussDose_cm As Decimal = Math.Abs(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X - m_AnschlussDoseUnterMaus.Location.X)
             Dim abstand_Y_KabelEndeAnAnschlussDose_cm As Decimal = Math.Abs(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y - m_AnschlussDoseUnterMaus.Location.Y)
@@ -62,21 +62,21 @@ Partial Public Class RoofElemente
                 'Das Kabel horizontal
                 Dim kabelImport As New PointF(m_AnschlussDoseUnterMaus.Location.X, _
                                               AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y)
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             ElseIf abstand_Y_KabelEndeAnAnschlussDose_cm > abstand_X_KabelEndeAnAnschlussDose_cm Then
                 'Als senkrechtes Kabel
                 Dim kabelImport As New PointF(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X, _
                                               m_AnschlussDoseUnterMaus.Location.Y)
                 ' A tie (dx = dy) takes the same vertical corner as this branch.
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             Else
                 'Die klassische Funktion
                 Dim kabelImport As New PointF(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X, _
                                               m_AnschlussDoseUnterMaus.Location.Y)
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             End If
 
-            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
         End If
 
         ' Every entry with this ID is marked, not just the first.

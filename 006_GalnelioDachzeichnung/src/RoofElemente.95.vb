@@ -353,7 +353,7 @@ Partial Public Class RoofElemente
         'wird als zoomoriginpoint benutzt, bestimmt welcher Punkt des Pictureboxes an immer gleicher Stellen (negativer Stelle im origin) bleibt
         tmp_matrixStartAtOriginLU.Translate(Me.Width / 2.0! + Me.ZoomHandVerschiebung.X, Me.Width / 2.0! + Me.ZoomHandVerschiebung.Y)
         'Zoom einbauen in wert, da schon in mm und nicht Pixel
-        tmp_matrixStartAtOriginLU.Scale(Me.MPPScale_PixelPerCM / Me.parentRoof.MPPScale_PixelPerCM, Me.MPPScale_PixelPerCM / Me.parentRoof.MPPScale_PixelPerCM)
+        tmp_matrixStartAtOriginLU.Scale(Me.ScaleFactor / Me.parentRoof.ScaleFactor, Me.ScaleFactor / Me.parentRoof.ScaleFactor)
         'ganzes Koord-System an 0/0 spiegeln
         tmp_matrixStartAtOriginLU.Scale(1.0, -1.0)
 

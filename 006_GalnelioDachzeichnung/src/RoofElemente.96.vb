@@ -105,8 +105,8 @@ Partial Public Class RoofElemente
                 For intForVerblechung As Integer = 0 To ListeVerblechungen.Count - 1
                     p_Graphic.DrawImage(ListeVerblechungen.Item(intForVerblechung).Image,
                                         New Point(ListeVerblechungen.Item(intForVerblechung).Location.X +
-                                        parentRoof.BackPnl.Location.X, ListeVerblechungen.Item(intForVerblechung).Location.Y +
-                                        parentRoof.BackPnl.Location.Y))
+                                        parentRoof.RoofFrame.Location.X, ListeVerblechungen.Item(intForVerblechung).Location.Y +
+                                        parentRoof.RoofFrame.Location.Y))
                 Next
             End If
         Catch ex As Exception
@@ -127,8 +127,8 @@ Partial Public Class RoofElemente
                 For intForBuegel As Integer = 0 To ListeBuegel.Count - 1
                     p_Graphic.DrawImage(ListeBuegel.Item(intForBuegel).Image,
                                         New Point(ListeBuegel.Item(intForBuegel).Location.X +
-                                        parentRoof.BackPnl.Location.X, ListeBuegel.Item(intForBuegel).Location.Y +
-                                        parentRoof.BackPnl.Location.Y))
+                                        parentRoof.RoofFrame.Location.X, ListeBuegel.Item(intForBuegel).Location.Y +
+                                        parentRoof.RoofFrame.Location.Y))
                 Next
             End If
         Catch ex As Exception

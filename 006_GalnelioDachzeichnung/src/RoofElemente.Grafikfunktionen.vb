@@ -370,7 +370,7 @@ Partial Public Class RoofElemente
         ' The control size is divided by cmProportionFaktor and multiplied by 10. With Width 801,
         ' Height 600 and a factor of 2, the frame is 4000 wide and 3000 high, and it starts at x =
         ' 1.
-        nRoofDrawingRectFrame = New Rectangle(1, 0, (Me.Width - 1) / (Me.cmProportionFaktor) * 10, Me.Height / (Me.cmProportionFaktor) * 10)
+        nRoofDrawingRectFrame = New Rectangle(1, 0, (Me.Width - 1) / (Me.ScaleFactor) * 10, Me.Height / (Me.ScaleFactor) * 10)
 
 
         regRoofFrame = New Region(nRoofDrawingRectFrame)
@@ -399,13 +399,13 @@ Partial Public Class RoofElemente
 
         Rgn = New Region()
         ' New Region() is infinite, so it has to be made empty when there is no roof polygon.
-        If Me.GraphicsDach Is Nothing OrElse Me.GraphicsDach.Length = 0 Then
+        If Me.m_Points Is Nothing OrElse Me.m_Points.Length = 0 Then
 
             Rgn.MakeEmpty()
         Else
 
             gp = New GraphicsPath()
-            gp.AddPolygon(Me.GraphicsDach)
+            gp.AddPolygon(Me.m_Points)
 
 
             Rgn = New Region(gp)

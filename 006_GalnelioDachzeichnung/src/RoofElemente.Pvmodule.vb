@@ -23,7 +23,7 @@ Partial Public Class RoofElemente
 
             Dim traceKabelZwischenAnschlussdosen As PointF
 
-            ScaleFactor = Me.m_ScaleFactor / Me.parentRoof.RoofObjectScaleFactor
+            ScaleFactor = Me.m_ScaleFactor / Me.parentRoof.ScaleFactor
 
             ' The list is replaced on every call, so earlier cable data in the target object is
             ' dropped.

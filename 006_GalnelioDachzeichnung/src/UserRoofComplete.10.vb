@@ -109,10 +109,10 @@ Partial Public Class UserRoofComplete
 
     Public Sub zoomFit()
         RaiseEvent WaitingStatusChanged(True)
-        If Me.Zoomfaktor <> 0.0F Then
+        If Me.ScaleFactor <> 0.0F Then
             ' The factor is the reciprocal of the current scaling. For example, a Skalierung of
             ' 2.0 passes 0.5 and a Skalierung of 0.5 passes 2.0.
-            zoomen(1.0F / RoofElemente1.Skalierung)
+            zoomen(1.0F / RoofElemente1.ScaleFactor)
         End If
         RaiseEvent WaitingStatusChanged(False)
     End Sub

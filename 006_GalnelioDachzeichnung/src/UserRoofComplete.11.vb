@@ -78,7 +78,7 @@ Partial Public Class UserRoofComplete
     End Function
 
     Public Function getBrushBorder() As Brush
-        If ColorSameBrush(ActiveRoofelement) Then
+        If ColorSameBrush(RoofElemente1) Then
             Return New SolidBrush(ColorInvert)
         Else
             Return New SolidBrush(Me.BrushBorder)
@@ -121,7 +121,7 @@ Partial Public Class UserRoofComplete
         ' ActiveRoofelement must be set before drawing, or this line throws a
         ' NullReferenceException. In Strangverschaltung mode the selection state is ignored and
         ' every rafter gets ColorInvert.
-        If ActiveRoofelement.DachModus = enumDachModus.Strangverschaltung Then
+        If RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
             Return New SolidBrush(ColorInvert)
         Else
             If p_Selected = True Then
@@ -156,7 +156,7 @@ Partial Public Class UserRoofComplete
     Public Function getBrushRoofbeam(ByVal p_Selected As Boolean) As Brush
         ' Same rule as the rafters: in Strangverschaltung mode every beam gets ColorInvert
         ' whatever p_Selected says, and ActiveRoofelement must not be Nothing.
-        If ActiveRoofelement.DachModus = enumDachModus.Strangverschaltung Then
+        If RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
             Return New SolidBrush(ColorInvert)
         Else
             If p_Selected Then
@@ -258,7 +258,7 @@ Partial Public Class UserRoofComplete
 
 
     Public Sub seitenAnsichtAusblenden()
-        ActiveRoofelement.seitenansichtAnzeigen(True)
+        RoofElemente1.seitenansichtAnzeigen(True)
     End Sub
 
 #Region "show SeitenAnsicht"

@@ -55,11 +55,11 @@ Partial Public Class UserRoofComplete
             ' The ruler takes LinealHoeheAufDerUnterenSeite_pixel on the left and at the bottom,
             ' so the drawing panel is shifted right and shrunk by that amount in both dimensions.
             If Not value Then
-                Me.PanelZeichenflaeche.Location = New System.Drawing.Point(0, 0)
-                Me.PanelZeichenflaeche.Size = New Size(Me.Size.Width, Me.Size.Height)
+                Me.RoofFrame.Location = New System.Drawing.Point(0, 0)
+                Me.RoofFrame.Size = New Size(Me.Size.Width, Me.Size.Height)
             Else
-                Me.PanelZeichenflaeche.Location = New System.Drawing.Point(Me.LinealHoeheAufDerUnterenSeite_pixel, 0)
-                Me.PanelZeichenflaeche.Size = New Size(Me.Size.Width - Me.LinealHoeheAufDerUnterenSeite_pixel, Me.Size.Height - Me.LinealHoeheAufDerUnterenSeite_pixel)
+                Me.RoofFrame.Location = New System.Drawing.Point(Me.LinealHoeheAufDerUnterenSeite_pixel, 0)
+                Me.RoofFrame.Size = New Size(Me.Size.Width - Me.LinealHoeheAufDerUnterenSeite_pixel, Me.Size.Height - Me.LinealHoeheAufDerUnterenSeite_pixel)
             End If
             ' Must run after the panel is resized, because the factor is computed from the panel
             ' size.
@@ -91,7 +91,7 @@ Partial Public Class UserRoofComplete
             ' Every read of this property, including reads by the designer, raises
             ' DachkonstruktionAusblenden with the stored value and the validity of the drawing
             ' loaded from file.
-            RaiseEvent DachkonstruktionAusblenden(Me.m_zeigeDachkonstruktion, Me.roofInc.ZeichneAusDateiIsGueltig)
+            RaiseEvent DachkonstruktionAusblenden(Me.m_zeigeDachkonstruktion, Me.RoofElemente1.ZeichneAusDateiIsGueltig)
             Return Me.m_zeigeDachkonstruktion
 
         End Get
@@ -116,23 +116,23 @@ Partial Public Class UserRoofComplete
     End Property
     Public Property Dacheckpunkte_cm() As System.Drawing.PointF()
         Get
-            Return Me.roofInc.getDacheckPunkteCM()
+            Return Me.RoofElemente1.getDacheckPunkteCM()
         End Get
         Set(ByVal value As System.Drawing.PointF())
             If (value IsNot Nothing) Then
                 ' The array is cloned so that later changes to the caller's array do not move the
                 ' roof corners. Nothing is ignored, and the existing points stay.
-                Me.roofInc.setDacheckPunkteCM(CType(value.Clone, System.Drawing.PointF()))
+                Me.RoofElemente1.setDacheckPunkteCM(CType(value.Clone, System.Drawing.PointF()))
             End If
         End Set
     End Property
 
     Public Property ModulHoeheZ_m() As Decimal
         Get
-            Return Me.roofInc.getModulHoehe()
+            Return Me.RoofElemente1.getModulHoehe()
         End Get
         Set(ByVal value As Decimal)
-            Me.roofInc.setModulHoehe(value)
+            Me.RoofElemente1.setModulHoehe(value)
         End Set
     End Property
 
@@ -163,11 +163,11 @@ Partial Public Class UserRoofComplete
         If p_Reset Then
             ' A reset reloads the background, switches to the module layer and refreshes the view,
             ' all before the roof is redrawn.
-            Me.roofInc.HintergrundBild_Load()
-            Me.roofInc.Dachmodus = enumDachModus.ModulEbene
-            Me.roofInc.aktualisiereAnsicht()
+            Me.RoofElemente1.HintergrundBild_Load()
+            Me.RoofElemente1.Dachmodus = enumDachModus.ModulEbene
+            Me.RoofElemente1.aktualisiereAnsicht()
         End If
-        Me.roofInc.drawRoof()
+        Me.RoofElemente1.drawRoof()
 
     End Sub
 
@@ -178,7 +178,7 @@ Partial Public Class UserRoofComplete
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Public Sub AktiviereAnsichtModulEbene(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.roofInc.Dachmodus = enumDachModus.ModulEbene
+        Me.RoofElemente1.Dachmodus = enumDachModus.ModulEbene
     End Sub
     ''' <summary>
     ''' Aktiviert die Gestellsystemebene als Ansicht
@@ -187,7 +187,7 @@ Partial Public Class UserRoofComplete
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Public Sub AktiviereAnsichtGestellsystemEbene(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.roofInc.Dachmodus = enumDachModus.GestellsystemEbene
+        Me.RoofElemente1.Dachmodus = enumDachModus.GestellsystemEbene
     End Sub
     ''' <summary>
     ''' Aktiviert die Seitenansicht.
@@ -196,7 +196,7 @@ Partial Public Class UserRoofComplete
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Public Sub AktiviereAnsichtSeitenAnsicht(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.roofInc.Dachmodus = enumDachModus.SeitenAnsicht
+        Me.RoofElemente1.Dachmodus = enumDachModus.SeitenAnsicht
     End Sub
     ''' <summary>
     ''' Aktiviert die Strangverschaltung als Ansicht.
@@ -205,7 +205,7 @@ Partial Public Class UserRoofComplete
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Public Sub AktiviereAnsichtStrangverschaltung(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.roofInc.Dachmodus = enumDachModus.Strangverschaltung
+        Me.RoofElemente1.Dachmodus = enumDachModus.Strangverschaltung
     End Sub
 
     ''' <summary>
@@ -215,7 +215,7 @@ Partial Public Class UserRoofComplete
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Public Sub AktiviereAnsichtVekabelung(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.roofInc.Dachmodus = enumDachModus.StrangverschaltungVekabelungsEbene
+        Me.RoofElemente1.Dachmodus = enumDachModus.StrangverschaltungVekabelungsEbene
     End Sub
 
     ''' <summary>
@@ -224,11 +224,11 @@ Partial Public Class UserRoofComplete
     ''' <remarks></remarks>
     Public Sub setzeStatikGueltig()
         ' This works by setting StatikVorhanden to False.
-        Me.roofInc.StatikVorhanden = False
+        Me.RoofElemente1.StatikVorhanden = False
     End Sub
 
     Public Function istStatikUnguelitg() As Boolean
-        Return Me.roofInc.istStatikUngueltig
+        Return Me.RoofElemente1.istStatikUngueltig
     End Function
 
     ''' <summary>
@@ -236,7 +236,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub selectiereAllePVModule()
-        Me.roofInc.selectiereAllePVModule()
+        Me.RoofElemente1.selectiereAllePVModule()
     End Sub
 
     ''' <summary>
@@ -247,12 +247,12 @@ Partial Public Class UserRoofComplete
     Public Function mussStatikNeuBerechnetWerden() As Boolean
         ' Returns True only when at least one PV module exists and either the roof changed or the
         ' statics are invalid. No roofInc, no list or an empty list gives False.
-        If Not Me.roofInc Is Nothing Then
-            If Not Me.roofInc.ListePVModule Is Nothing Then
-                If Me.roofInc.ListePVModule.Count >= 1 Then
+        If Not Me.RoofElemente1 Is Nothing Then
+            If Not Me.RoofElemente1.ListePVModule Is Nothing Then
+                If Me.RoofElemente1.ListePVModule.Count >= 1 Then
                     If Me.istDachVeraendert Then
                         Return True
-                    ElseIf Me.roofInc.istStatikUngueltig Then
+                    ElseIf Me.RoofElemente1.istStatikUngueltig Then
                         Return True
                     Else
                         Return False
@@ -270,7 +270,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub kopiereSelection()
-        Me.roofInc.kopieren()
+        Me.RoofElemente1.kopieren()
     End Sub
 
     ''' <summary>
@@ -278,7 +278,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub fuegeSelectionEin()
-        Me.roofInc.einfuegen()
+        Me.RoofElemente1.einfuegen()
     End Sub
 
     ''' <summary>
@@ -286,7 +286,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub schneideSelectionAus()
-        Me.roofInc.Ausschneiden()
+        Me.RoofElemente1.Ausschneiden()
     End Sub
 
 #Region "ContextMenu"
@@ -306,13 +306,13 @@ Partial Public Class UserRoofComplete
     ''' <param name="factor"></param>
     ''' <remarks></remarks>
     Public Sub RoofScale(ByVal factor As Single)
-        Me.roofInc.setRoofScale(factor)
+        Me.RoofElemente1.setRoofScale(factor)
         Me.DrawCoordinate(True)
     End Sub
 
 
     Public Sub HotKeyHandlung(ByVal HotKeyID As String)
-        Me.roofInc.HotKeyHandlungAusfuehren(HotKeyID)
+        Me.RoofElemente1.HotKeyHandlungAusfuehren(HotKeyID)
     End Sub
 
 
@@ -345,22 +345,22 @@ Partial Public Class UserRoofComplete
             If Me.m_SizeRealInCM.Height > 0 AndAlso Me.m_SizeRealInCM.Width > 0 Then
                 ' The real size wins only when both of its dimensions are positive; otherwise the
                 ' image size in cm is used.
-                m_ScaleFactor = Math.Max((Me.m_SizeRealInCM.Width) / (Me.PanelZeichenflaeche.Size.Width - Me.roofInc.roofpointSize), _
-                                 ((Me.m_SizeRealInCM.Height)) / (Me.PanelZeichenflaeche.Size.Height - Me.roofInc.roofpointSize))
+                m_ScaleFactor = Math.Max((Me.m_SizeRealInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.roofpointSize), _
+                                 ((Me.m_SizeRealInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.roofpointSize))
             Else
-                m_ScaleFactor = Math.Max((Me.m_SizeInCM.Width) / (Me.PanelZeichenflaeche.Size.Width - Me.roofInc.roofpointSize), _
-                                 ((Me.m_SizeInCM.Height)) / (Me.PanelZeichenflaeche.Size.Height - Me.roofInc.roofpointSize))
+                m_ScaleFactor = Math.Max((Me.m_SizeInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.roofpointSize), _
+                                 ((Me.m_SizeInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.roofpointSize))
             End If
 
             If Me.ResizeStart Then
             ElseIf p_UpdateRoof Then
-            ElseIf Me.roofInc.roofNeuEingelesen Then
+            ElseIf Me.RoofElemente1.roofNeuEingelesen Then
             End If
 
             ' Rescaling with 1 reapplies the new factor to the roof elements without an extra
             ' zoom. The ruler coordinates are then redrawn to match.
             If mem_ScaleFactor <> Me.m_ScaleFactor Then
-                Me.roofInc.setRoofScale(1)
+                Me.RoofElemente1.setRoofScale(1)
                 Me.DrawCoordinate(True)
             End If
         Catch ex As Exception

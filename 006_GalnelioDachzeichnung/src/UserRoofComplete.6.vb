@@ -18,11 +18,11 @@ Partial Public Class UserRoofComplete
 
 		' A zero width or height would make the Bitmap constructors below throw, so nothing is
 		' drawn for an empty panel.
-		If RoofPanel.ClientRectangle.Width = 0 Then
+		If RoofFrame.ClientRectangle.Width = 0 Then
 			Exit Sub
 		End If
 
-		If RoofPanel.ClientRectangle.Height = 0 Then
+		If RoofFrame.ClientRectangle.Height = 0 Then
 			Exit Sub
 		End If
 
@@ -30,9 +30,9 @@ Partial Public Class UserRoofComplete
 		' form even when no image is rendered.
 		If Me.ParentForm IsNot Nothing Then
 			Me.BackColor = Me.ParentForm.BackColor
-			RoofElementDrawedByTheUser.ModulsPicture.BackColor = Me.BackColor
-			RoofElementDrawedByTheUser.HooksPicture.BackColor = Me.BackColor
-			RoofElementDrawedByTheUser.BackgroundPicture.BackColor = Me.BackColor
+			RoofElemente1.ModulsPicture.BackColor = Me.BackColor
+			RoofElemente1.HooksPicture.BackColor = Me.BackColor
+			RoofElemente1.BackgroundPicture.BackColor = Me.BackColor
 		Else
 			Me.BackColor = SystemColors.Control
 		End If
@@ -43,115 +43,115 @@ Partial Public Class UserRoofComplete
 
 		' Skipped while the user is drawing, so the background is not rebuilt under an unfinished
 		' edit.
-		If RoofElementDrawedByTheUser IsNot Nothing AndAlso RoofElementDrawedByTheUser.IsDrawing Then
+		If RoofElemente1 IsNot Nothing AndAlso RoofElemente1.IsDrawing Then
 			Exit Sub
 		End If
 
-		If RoofElementDrawedByTheUser Is Nothing Then
+		If RoofElemente1 Is Nothing Then
 			Exit Sub
 		End If
 
 		' Breite des Hintergrundbildes
-		If 0 - RoofPanel.AutoScrollPosition.X >= RoofPanel.ClientRectangle.Width Then
+		If 0 - RoofFrame.AutoScrollPosition.X >= RoofFrame.ClientRectangle.Width Then
 			' AutoScrollPosition is negative when scrolled, so 0 - X is the scroll distance. For a
 			' width of 200: scrolled 100 gives 300 with offsetX 100, scrolled 200 gives 200, and
 			' scrolled 300 (ratio 1.5) gives 300.
-			If 0 - RoofPanel.AutoScrollPosition.X = RoofPanel.ClientRectangle.Width Then
-				propobreite = RoofPanel.ClientRectangle.Width
-			ElseIf (0 - RoofPanel.AutoScrollPosition.X) / RoofPanel.ClientRectangle.Width < 2 Then
-				propobreite = 0 - RoofPanel.AutoScrollPosition.X
+			If 0 - RoofFrame.AutoScrollPosition.X = RoofFrame.ClientRectangle.Width Then
+				propobreite = RoofFrame.ClientRectangle.Width
+			ElseIf (0 - RoofFrame.AutoScrollPosition.X) / RoofFrame.ClientRectangle.Width < 2 Then
+				propobreite = 0 - RoofFrame.AutoScrollPosition.X
 			Else
-				propobreite = CalculateBucketSize(0 - RoofPanel.AutoScrollPosition.X + RoofPanel.ClientRectangle.Width, RoofPanel.ClientRectangle.Width)
+				propobreite = CalculateBucketSize(0 - RoofFrame.AutoScrollPosition.X + RoofFrame.ClientRectangle.Width, RoofFrame.ClientRectangle.Width)
 			End If
 		Else
-			propobreite = 0 - RoofPanel.AutoScrollPosition.X + RoofPanel.ClientRectangle.Width
-			offsetX = 0 - RoofPanel.AutoScrollPosition.X
+			propobreite = 0 - RoofFrame.AutoScrollPosition.X + RoofFrame.ClientRectangle.Width
+			offsetX = 0 - RoofFrame.AutoScrollPosition.X
 		End If
 
 		' Höhe des Hintergrundbildes
-		If 0 - RoofPanel.AutoScrollPosition.Y >= RoofPanel.ClientRectangle.Height Then
+		If 0 - RoofFrame.AutoScrollPosition.Y >= RoofFrame.ClientRectangle.Height Then
 			' Same rule as for the width. offsetY stays 0 unless the scroll distance is below one
 			' client height.
-			If 0 - RoofPanel.AutoScrollPosition.Y = RoofPanel.ClientRectangle.Height Then
-				propohöhe = RoofPanel.ClientRectangle.Height
-			ElseIf (0 - RoofPanel.AutoScrollPosition.Y) / RoofPanel.ClientRectangle.Height < 2 Then
-				propohöhe = 0 - RoofPanel.AutoScrollPosition.Y
+			If 0 - RoofFrame.AutoScrollPosition.Y = RoofFrame.ClientRectangle.Height Then
+				propohöhe = RoofFrame.ClientRectangle.Height
+			ElseIf (0 - RoofFrame.AutoScrollPosition.Y) / RoofFrame.ClientRectangle.Height < 2 Then
+				propohöhe = 0 - RoofFrame.AutoScrollPosition.Y
 			Else
-				propohöhe = CalculateBucketSize(0 - RoofPanel.AutoScrollPosition.Y + RoofPanel.ClientRectangle.Height, RoofPanel.ClientRectangle.Height)
+				propohöhe = CalculateBucketSize(0 - RoofFrame.AutoScrollPosition.Y + RoofFrame.ClientRectangle.Height, RoofFrame.ClientRectangle.Height)
 			End If
 		Else
-			propohöhe = 0 - RoofPanel.AutoScrollPosition.Y + RoofPanel.ClientRectangle.Height
-			offsetY = 0 - RoofPanel.AutoScrollPosition.Y
+			propohöhe = 0 - RoofFrame.AutoScrollPosition.Y + RoofFrame.ClientRectangle.Height
+			offsetY = 0 - RoofFrame.AutoScrollPosition.Y
 		End If
 
-		cliprect = RoofPanel.ClientRectangle
-		pic = New Bitmap(cliprect.Width, RoofPanel.ClientRectangle.Height)
+		cliprect = RoofFrame.ClientRectangle
+		pic = New Bitmap(cliprect.Width, RoofFrame.ClientRectangle.Height)
 		graph = System.Drawing.Graphics.FromImage(pic)
 		' When there is a parent form, this colour equals its back colour.
-		graph.Clear(RoofElementDrawedByTheUser.ModulsPicture.BackColor)
+		graph.Clear(RoofElemente1.ModulsPicture.BackColor)
 
 		regionElement = New System.Drawing.Region()
 		regionFill = New System.Drawing.Region()
 
 		' Dachfläche
 		Try
-			If RoofElementDrawedByTheUser.RoofRegion Is Nothing Then
+			If RoofElemente1.RoofRegion Is Nothing Then
 				Exit Sub
 			End If
 
 			' The region is copied so that Intersect and Translate leave the element's own region
 			' unchanged.
-			regionElement = New System.Drawing.Region(RoofElementDrawedByTheUser.RoofRegion.GetRegionData())
+			regionElement = New System.Drawing.Region(RoofElemente1.RoofRegion.GetRegionData())
 			' The clip rectangle is in scrolled content coordinates. The translate moves the
 			' result back into client coordinates. Scrolled 300 right, content x 350 lands at 50.
-			cliprect = New Rectangle(New Point(0 - RoofPanel.AutoScrollPosition.X, 0 - RoofPanel.AutoScrollPosition.Y), RoofPanel.ClientRectangle.Size)
+			cliprect = New Rectangle(New Point(0 - RoofFrame.AutoScrollPosition.X, 0 - RoofFrame.AutoScrollPosition.Y), RoofFrame.ClientRectangle.Size)
 			regionFill = New System.Drawing.Region(cliprect)
 			regionFill.Intersect(regionElement)
-			regionFill.Translate(RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+			regionFill.Translate(RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			graph.FillRegion(RoofBrush, regionFill)
 		Catch ex As Exception
 		End Try
 
 		Try
 			If ShowEinteilung Then
-				CType(RoofElementDrawedByTheUser, RoofElemente).DrawEinteilungCalnovia(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+				CType(RoofElemente1, RoofElemente).DrawEinteilungCalnovia(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			End If
 		Catch ex As Exception
 		End Try
 
-		If CType(RoofElementDrawedByTheUser, RoofElemente).AreRoofpointsClosed(Nothing) Then
-			CType(RoofElementDrawedByTheUser, RoofElemente).DrawDachkonstruktion(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y, 0)
-		ElseIf RoofElementDrawedByTheUser.RoofPoints IsNot Nothing AndAlso RoofElementDrawedByTheUser.RoofPoints.GetLength(0) >= 2 Then
-			graph.DrawLines(Pens.Black, RoofElementDrawedByTheUser.RoofPoints)
+		If CType(RoofElemente1, RoofElemente).AreRoofpointsClosed(Nothing) Then
+			CType(RoofElemente1, RoofElemente).DrawDachkonstruktion(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y, 0)
+		ElseIf RoofElemente1.RoofPoints IsNot Nothing AndAlso RoofElemente1.RoofPoints.GetLength(0) >= 2 Then
+			graph.DrawLines(Pens.Black, RoofElemente1.RoofPoints)
 		End If
 
-		If RoofElementDrawedByTheUser.ShowModulRaster Then
-			CType(RoofElementDrawedByTheUser, RoofElemente).DrawModulRaster(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+		If RoofElemente1.ShowModulRaster Then
+			CType(RoofElemente1, RoofElemente).DrawModulRaster(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 		End If
 
 		' Hakenfläche
-		If RoofElementDrawedByTheUser.HooksPicture.Region IsNot Nothing Then
-			regionElement = New System.Drawing.Region(RoofElementDrawedByTheUser.HooksPicture.Region.GetRegionData())
-			cliprect = New Rectangle(New Point(0 - RoofPanel.AutoScrollPosition.X, 0 - RoofPanel.AutoScrollPosition.Y), RoofPanel.ClientRectangle.Size)
+		If RoofElemente1.HooksPicture.Region IsNot Nothing Then
+			regionElement = New System.Drawing.Region(RoofElemente1.HooksPicture.Region.GetRegionData())
+			cliprect = New Rectangle(New Point(0 - RoofFrame.AutoScrollPosition.X, 0 - RoofFrame.AutoScrollPosition.Y), RoofFrame.ClientRectangle.Size)
 			regionFill = New System.Drawing.Region(cliprect)
 			regionFill.Intersect(regionElement)
-			regionFill.Translate(RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+			regionFill.Translate(RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			graph.FillRegion(HooksBrush, regionFill)
 		End If
 
 		' Modulfläche
-		If RoofElementDrawedByTheUser.ModulsPicture.Region IsNot Nothing Then
-			regionElement = New System.Drawing.Region(RoofElementDrawedByTheUser.ModulsPicture.Region.GetRegionData())
-			cliprect = New Rectangle(New Point(0 - RoofPanel.AutoScrollPosition.X, 0 - RoofPanel.AutoScrollPosition.Y), RoofPanel.ClientRectangle.Size)
+		If RoofElemente1.ModulsPicture.Region IsNot Nothing Then
+			regionElement = New System.Drawing.Region(RoofElemente1.ModulsPicture.Region.GetRegionData())
+			cliprect = New Rectangle(New Point(0 - RoofFrame.AutoScrollPosition.X, 0 - RoofFrame.AutoScrollPosition.Y), RoofFrame.ClientRectangle.Size)
 			regionFill = New System.Drawing.Region(cliprect)
 			regionFill.Intersect(regionElement)
-			regionFill.Translate(RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+			regionFill.Translate(RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			graph.FillRegion(ModulsBrush, regionFill)
 		End If
 
 		Try
-			If RoofElementDrawedByTheUser.RoofdisplayModus = enumDachModus.GestellsystemEbene Then
-				CType(RoofElementDrawedByTheUser, RoofElemente).DrawDachPunkte(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+			If RoofElemente1.RoofdisplayModus = enumDachModus.GestellsystemEbene Then
+				CType(RoofElemente1, RoofElemente).DrawDachPunkte(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			End If
 		Catch ex As Exception
 			SonnenpunktExceptionHandler.Add("Error@UserRoofComplete:UpdateBackground:DrawCoordinate:" & ex.Message & vbCrLf & ex.StackTrace)
@@ -162,42 +162,42 @@ Partial Public Class UserRoofComplete
 		doIt = False
 		RaiseEvent FirstUndSuedenAnzeigen(Me, Nothing, doIt)
 
-		If RoofElementDrawedByTheUser.HasFirst AndAlso doIt Then
-			CType(RoofElementDrawedByTheUser, RoofElemente).drawFirst(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
-			CType(RoofElementDrawedByTheUser, RoofElemente).drawSueden(graph, RoofPanel.AutoScrollPosition.X, RoofPanel.AutoScrollPosition.Y)
+		If RoofElemente1.HasFirst AndAlso doIt Then
+			CType(RoofElemente1, RoofElemente).drawFirst(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
+			CType(RoofElemente1, RoofElemente).drawSueden(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 		End If
 
 		backpic = Nothing
 
 		' Hintergrundbild an die Anzeigeebenen übergeben
 		Try
-			RoofPanel.BackgroundImage = pic
+			RoofFrame.BackgroundImage = pic
 			' This image is sized by the width and height computed above, and the client-sized
 			' image is placed at offsetX and offsetY within it.
 			backpic = New Bitmap(propobreite, propohöhe)
 			graph = System.Drawing.Graphics.FromImage(backpic)
 			graph.Clear(Color.Transparent)
 			graph.DrawImage(pic, New Point(offsetX, offsetY))
-			Me.AutoScrollOffset = New Point(offsetX - RoofPanel.AutoScrollPosition.X, offsetY - RoofPanel.AutoScrollPosition.Y)
+			Me.AutoScrollOffset = New Point(offsetX - RoofFrame.AutoScrollPosition.X, offsetY - RoofFrame.AutoScrollPosition.Y)
 
-			RoofElementDrawedByTheUser.BackgroundPicture.Image = pic
-			viewerOffSet = New System.Windows.Forms.Padding(0 - RoofPanel.AutoScrollPosition.X, 0 - RoofPanel.AutoScrollPosition.Y, 0, 0)
-			RoofElementDrawedByTheUser.BackgroundPicture.Padding = viewerOffSet
-			RoofElementDrawedByTheUser.BackgroundPicture.Refresh()
+			RoofElemente1.BackgroundPicture.Image = pic
+			viewerOffSet = New System.Windows.Forms.Padding(0 - RoofFrame.AutoScrollPosition.X, 0 - RoofFrame.AutoScrollPosition.Y, 0, 0)
+			RoofElemente1.BackgroundPicture.Padding = viewerOffSet
+			RoofElemente1.BackgroundPicture.Refresh()
 
 			' The hooks layer gets its own copy, while the background and module layers share pic.
-			RoofElementDrawedByTheUser.HooksPicture.Image = New Bitmap(pic)
-			RoofElementDrawedByTheUser.HooksPicture.Padding = viewerOffSet
-			RoofElementDrawedByTheUser.HooksPicture.Refresh()
+			RoofElemente1.HooksPicture.Image = New Bitmap(pic)
+			RoofElemente1.HooksPicture.Padding = viewerOffSet
+			RoofElemente1.HooksPicture.Refresh()
 
-			RoofElementDrawedByTheUser.ModulsPicture.Image = pic
-			RoofElementDrawedByTheUser.ModulsPicture.Padding = viewerOffSet
-			RoofElementDrawedByTheUser.ModulsPicture.Refresh()
+			RoofElemente1.ModulsPicture.Image = pic
+			RoofElemente1.ModulsPicture.Padding = viewerOffSet
+			RoofElemente1.ModulsPicture.Refresh()
 
-			RoofElementDrawedByTheUser.BackgroundImage = backpic
+			RoofElemente1.BackgroundImage = backpic
 			' Tile repeats backpic when the element is larger than the image.
-			RoofElementDrawedByTheUser.BackgroundImageLayout = ImageLayout.Tile
-			RoofElementDrawedByTheUser.Refresh()
+			RoofElemente1.BackgroundImageLayout = ImageLayout.Tile
+			RoofElemente1.Refresh()
 		Catch ex As Exception
 			SonnenpunktExceptionHandler.Add("Error@UserRoofComplete:UpdateBackground:ErrorSavingFile:" & ex.StackTrace & vbCrLf & ex.Message)
 		End Try

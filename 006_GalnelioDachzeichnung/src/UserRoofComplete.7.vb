@@ -24,10 +24,10 @@ Partial Public Class UserRoofComplete
         ' While m_ByInit is set, nothing is drawn and Repaint is not called.
         If m_ByInit Then Return
 
-        If Me.roof IsNot Nothing Then
+        If Me.RoofElemente1 IsNot Nothing Then
             ' Only a disposed roof stops here. A missing roof fails at its first use inside the
             ' Try and is reported by the Catch.
-            If Me.roof.IsDisposed Then Return
+            If Me.RoofElemente1.IsDisposed Then Return
         End If
 
         bmp = New Bitmap(Me.Width, Me.Height)
@@ -56,10 +56,10 @@ Partial Public Class UserRoofComplete
             '------------------------------------------------------------------
             'X - Achse beschriften
             '------------------------------------------------------------------
-            Dim cmPix_Width As Single = 100 * (Me.roof.Zoom / Me.scale2D) '1m in Pix (Breite)
+            Dim cmPix_Width As Single = 100 * (Me.RoofElemente1.Zoom / Me.ScaleFactor) '1m in Pix (Breite)
             ' Pixels per metre on screen: 100 cm times Zoom / scale2D, which is pixels per cm.
             ' Example: Zoom 1 and scale2D 2 give 50 px per metre.
-            Dim cmPix_Height As Single = 100 * (Me.roof.Zoom / Me.scale2D) '1m in Pix (Höhe)
+            Dim cmPix_Height As Single = 100 * (Me.RoofElemente1.Zoom / Me.ScaleFactor) '1m in Pix (Höhe)
 
             ' Keeps the starting spacing between 30 and 100 px at any zoom.
             If cmPix_Width < 30 Then
@@ -77,7 +77,7 @@ Partial Public Class UserRoofComplete
             'Wir suchen immer tendentiell den kleinsten Teiler der durch 10 teilbar ist
             'Danach rechnen wir wieder um.
             'Nach oben gehen...
-            While CInt(cmPix_Width * (Me.scale2D / Me.roof.Zoom)) Mod 10 <> 0
+            While CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.Zoom)) Mod 10 <> 0
                 ' Raises the spacing one pixel at a time until it covers a whole multiple of 10
                 ' cm, so every label is a round value. Example: at 0.35 px per cm, 30 px is 85.7
                 ' cm and rounds to 86. The loop stops at 35 px, which is exactly 100 cm. The
@@ -88,24 +88,24 @@ Partial Public Class UserRoofComplete
             ' helfe_Width is the step in cm used for the labels. tempWidth converts it back to
             ' pixels, so the ticks sit exactly on those cm values. Example: 100 cm at 0.35 px per
             ' cm gives 35 px.
-            Dim helfe_Width As Integer = CInt(cmPix_Width * (Me.scale2D / Me.roof.Zoom))
-            Dim tempWidth As Single = helfe_Width / (Me.scale2D / Me.roof.Zoom)
+            Dim helfe_Width As Integer = CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.Zoom))
+            Dim tempWidth As Single = helfe_Width / (Me.ScaleFactor / Me.RoofElemente1.Zoom)
 
-            While CInt(cmPix_Height * (Me.scale2D / Me.roof.Zoom)) Mod 10 <> 0
+            While CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.Zoom)) Mod 10 <> 0
                 cmPix_Height += 1
             End While
 
-            Dim helfe_Height As Integer = CInt(cmPix_Height * (Me.scale2D / Me.roof.Zoom))
-            Dim tempHeight As Single = helfe_Height / (Me.scale2D / Me.roof.Zoom)
+            Dim helfe_Height As Integer = CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.Zoom))
+            Dim tempHeight As Single = helfe_Height / (Me.ScaleFactor / Me.RoofElemente1.Zoom)
 
             'Null setzen
             Dim _Z As Integer = 0
             ' Origin in pixels: half the roof size plus the origin offset in cm converted by Zoom
             ' / scale2D. It is then shifted by the scroll position and OffsetX. AutoScrollPosition
             ' is zero or negative, so scrolling moves the origin left.
-            Dim _RoofNull As Single = Me.roof.RoofSize / 2 + (DirectCast(Me.roof, RoofElemente).Origin_cm.X * (Me.roof.Zoom / Me.scale2D))
-            _RoofNull = _RoofNull + Me.PanelRoof.AutoScrollPosition.X + Me.roof.OffsetX
-            Dim _Rest As Integer = Math.Max(Me.Width - Me.PanelRoof.Width - 50, Me.roof.Width)
+            Dim _RoofNull As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.X * (Me.RoofElemente1.Zoom / Me.ScaleFactor))
+            _RoofNull = _RoofNull + Me.RoofFrame.AutoScrollPosition.X + Me.RoofElemente1.OffsetX
+            Dim _Rest As Integer = Math.Max(Me.Width - Me.RoofFrame.Width - 50, Me.RoofElemente1.Width)
             ' sr is the index of the last tick to the right that stays within _Rest. CInt rounds,
             ' so sr is lowered by one when rounding overshot. Example: 200 px of room at 35 px per
             ' step gives 5.71, rounded to 6; 210 is more than 200, so sr becomes 5.
@@ -170,11 +170,11 @@ Partial Public Class UserRoofComplete
             'Y - Achse beschriften
             '------------------------------------------------------------------
             _Z = 0
-            Dim _RoofNull_Height As Single = Me.roof.RoofSize / 2 + (DirectCast(Me.roof, RoofElemente).Origin_cm.Y * (Me.roof.Zoom / Me.scale2D)) + Me.roof.OffsetY
-            _RoofNull_Height += Me.PanelRoof.AutoScrollPosition.Y
+            Dim _RoofNull_Height As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.Y * (Me.RoofElemente1.Zoom / Me.ScaleFactor)) + Me.RoofElemente1.OffsetY
+            _RoofNull_Height += Me.RoofFrame.AutoScrollPosition.Y
 
             'Oben
-            For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.roof.Height) Step tempHeight
+            For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.RoofElemente1.Height) Step tempHeight
                 ' Ticks past the x axis line are skipped, but the loop runs on to the roof height,
                 ' so the counter keeps counting.
                 If _i <= Me.Height - 50 Then
@@ -266,7 +266,7 @@ Partial Public Class UserRoofComplete
 
                 Else
                     'gedreht Zeichnen
-                    Dim g_s As Graphics = Graphics.FromImage(Me.roof.PictureBoxDrehung.Image)
+                    Dim g_s As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxDrehung.Image)
 
                     ' The rotation is about the image's top-left corner. It is undone after
                     ' drawing, so the same Graphics is left unrotated.
@@ -287,10 +287,10 @@ Partial Public Class UserRoofComplete
                         winkel_Pult = -winkel_Pult - 90
                     End If
 
-                    _RoofNull = DirectCast(Me.roof.getPoints(), PointF())(3).X
-                    _RoofNull_Height = DirectCast(Me.roof.getPoints(), PointF())(3).Y
+                    _RoofNull = DirectCast(Me.RoofElemente1.getPoints(), PointF())(3).X
+                    _RoofNull_Height = DirectCast(Me.RoofElemente1.getPoints(), PointF())(3).Y
                     Dim delta_roofNull_to_SD As Single = _RoofNull_Height * Math.Sin(winkel / 180 * Math.PI)  'Winkel zum Eckpunkt rechts Unten
-                    Dim delta_SD_to_X As Single = DirectCast(Me.roof.getPoints(), PointF())(0).Y - (Me.roof.RoofSize / 2)
+                    Dim delta_SD_to_X As Single = DirectCast(Me.RoofElemente1.getPoints(), PointF())(0).Y - (Me.RoofElemente1.RoofSize / 2)
 
                     _Z = 0
 
@@ -298,9 +298,9 @@ Partial Public Class UserRoofComplete
                     'AS = Ankathete Seite
                     Dim delta_GS_to_AS As Single = -delta_SD_to_X * Math.Cos(winkel_Pult / 180 * Math.PI)
                     Dim delta_anteil_Dach As Single = delta_SD_to_X * Math.Sin(winkel_Pult / 180 * Math.PI)
-                    _RoofNull_Height = delta_anteil_Dach + ((_RoofNull_Height - (Me.roof.RoofSize / 2)) / Math.Sin(winkel_Pult / 180 * Math.PI)) - delta_SD_to_X + (Me.roof.RoofSize / 2)
+                    _RoofNull_Height = delta_anteil_Dach + ((_RoofNull_Height - (Me.RoofElemente1.RoofSize / 2)) / Math.Sin(winkel_Pult / 180 * Math.PI)) - delta_SD_to_X + (Me.RoofElemente1.RoofSize / 2)
 
-                    _RoofNull = delta_GS_to_AS + Me.roof.RoofSize / 2
+                    _RoofNull = delta_GS_to_AS + Me.RoofElemente1.RoofSize / 2
 
                     g_s.DrawLine(Pens.Black, _RoofNull, _RoofNull_Height, CSng(Me.Width / Math.Sin(winkel_Pult / 180 * Math.PI)), _RoofNull_Height)
                     g_s.DrawLine(Pens.Black, _RoofNull, _RoofNull_Height, _RoofNull, _RoofNull_Height - CSng(Me.Height / Math.Cos(winkel_Pult / 180 * Math.PI)))
@@ -334,7 +334,7 @@ Partial Public Class UserRoofComplete
                     Next
 
                     g_s.RotateTransform(-winkel)
-                    Me.roof.PictureBoxHintergrund.Invalidate()
+                    Me.RoofElemente1.PictureBoxHintergrund.Invalidate()
 
                 End If
             End If
@@ -342,125 +342,125 @@ Partial Public Class UserRoofComplete
             '--------------------------------------------------------
             'Gitternetz
             '--------------------------------------------------------
-            If Me.roof.PictureBoxHintergrund Is Nothing Then Return
+            If Me.RoofElemente1.PictureBoxHintergrund Is Nothing Then Return
             ' Without a background image the method ends here, after the axes have already been
             ' repainted.
-            If Me.roof.PictureBoxHintergrund.Image Is Nothing Then Return
+            If Me.RoofElemente1.PictureBoxHintergrund.Image Is Nothing Then Return
 
             ' If the rotated branch ran, _RoofNull and _RoofNull_Height now hold the values
             ' computed for the rotated axes, and the grid starts from those. The grid is drawn
             ' into the images themselves, so it stays there after this call. With ShowGrid off
             ' nothing is drawn, and lines from an earlier call are not removed here.
-            Dim g_Hintergrund As Graphics = Graphics.FromImage(Me.roof.PictureBoxHintergrund.Image)
+            Dim g_Hintergrund As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxHintergrund.Image)
             If Me.ShowGrid Then
                 ' Grid positions use _i directly, without the 50-pixel margin added for the axis
                 ' ticks.
-                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.roof.Width + 50) Step tempWidth
-                    g_Hintergrund.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxHintergrund.Height)
-                    g_Hintergrund.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxHintergrund.Height)
+                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.RoofElemente1.Width + 50) Step tempWidth
+                    g_Hintergrund.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxHintergrund.Height)
+                    g_Hintergrund.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxHintergrund.Height)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull To 0 Step -tempWidth
-                    g_Hintergrund.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxHintergrund.Height)
-                    g_Hintergrund.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxHintergrund.Height)
+                    g_Hintergrund.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxHintergrund.Height)
+                    g_Hintergrund.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxHintergrund.Height)
                     _Z += 1
                 Next
                 _Z = 0
-                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.roof.Height) Step tempHeight
-                    g_Hintergrund.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxHintergrund.Width, _i)
-                    g_Hintergrund.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxHintergrund.Width, _i + tempHeight / 2)
+                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.RoofElemente1.Height) Step tempHeight
+                    g_Hintergrund.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxHintergrund.Width, _i)
+                    g_Hintergrund.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxHintergrund.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull_Height To 0 Step -tempHeight
-                    g_Hintergrund.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxHintergrund.Width, _i)
-                    g_Hintergrund.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxHintergrund.Width, _i + tempHeight / 2)
+                    g_Hintergrund.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxHintergrund.Width, _i)
+                    g_Hintergrund.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxHintergrund.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
             End If
             g_Hintergrund = Nothing
 
-            Dim g_Drehung As Graphics = Graphics.FromImage(Me.roof.PictureBoxDrehung.Image)
+            Dim g_Drehung As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxDrehung.Image)
             If Me.ShowGrid Then
-                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.roof.Width + 50) Step tempWidth
-                    g_Drehung.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxDrehung.Height)
-                    g_Drehung.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxDrehung.Height)
+                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.RoofElemente1.Width + 50) Step tempWidth
+                    g_Drehung.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxDrehung.Height)
+                    g_Drehung.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxDrehung.Height)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull To 0 Step -tempWidth
-                    g_Drehung.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxDrehung.Height)
-                    g_Drehung.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxDrehung.Height)
+                    g_Drehung.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxDrehung.Height)
+                    g_Drehung.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxDrehung.Height)
                     _Z += 1
                 Next
                 _Z = 0
-                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.roof.Height) Step tempHeight
-                    g_Drehung.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxDrehung.Width, _i)
-                    g_Drehung.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxDrehung.Width, _i + tempHeight / 2)
+                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.RoofElemente1.Height) Step tempHeight
+                    g_Drehung.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxDrehung.Width, _i)
+                    g_Drehung.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxDrehung.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull_Height To 0 Step -tempHeight
-                    g_Drehung.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxDrehung.Width, _i)
-                    g_Drehung.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxDrehung.Width, _i + tempHeight / 2)
+                    g_Drehung.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxDrehung.Width, _i)
+                    g_Drehung.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxDrehung.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
             End If
             g_Drehung = Nothing
 
-            Dim g_Generator As Graphics = Graphics.FromImage(Me.roof.PictureBoxGenerator.Image)
+            Dim g_Generator As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxGenerator.Image)
             If Me.ShowGrid Then
-                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.roof.Width + 50) Step tempWidth
-                    g_Generator.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxGenerator.Height)
-                    g_Generator.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxGenerator.Height)
+                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.RoofElemente1.Width + 50) Step tempWidth
+                    g_Generator.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxGenerator.Height)
+                    g_Generator.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxGenerator.Height)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull To 0 Step -tempWidth
-                    g_Generator.DrawLine(_Pen, _i, 0, _i, Me.roof.PictureBoxGenerator.Height)
-                    g_Generator.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.PictureBoxGenerator.Height)
+                    g_Generator.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.PictureBoxGenerator.Height)
+                    g_Generator.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.PictureBoxGenerator.Height)
                     _Z += 1
                 Next
                 _Z = 0
-                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.roof.Height) Step tempHeight
-                    g_Generator.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxGenerator.Width, _i)
-                    g_Generator.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxGenerator.Width, _i + tempHeight / 2)
+                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.RoofElemente1.Height) Step tempHeight
+                    g_Generator.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxGenerator.Width, _i)
+                    g_Generator.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxGenerator.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull_Height To 0 Step -tempHeight
-                    g_Generator.DrawLine(_Pen, 0, _i, Me.roof.PictureBoxGenerator.Width, _i)
-                    g_Generator.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.PictureBoxGenerator.Width, _i + tempHeight / 2)
+                    g_Generator.DrawLine(_Pen, 0, _i, Me.RoofElemente1.PictureBoxGenerator.Width, _i)
+                    g_Generator.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.PictureBoxGenerator.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
             End If
             g_Generator = Nothing
 
             ' Lines here span roof.Width and roof.Height rather than the image's own size.
-            Dim g_PVModul As Graphics = Graphics.FromImage(Me.roof.BackgroundImageVirtuellPVModul)
+            Dim g_PVModul As Graphics = Graphics.FromImage(Me.RoofElemente1.BackgroundImageVirtuellPVModul)
             If Me.ShowGrid Then
-                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.roof.Width + 50) Step tempWidth
-                    g_PVModul.DrawLine(_Pen, _i, 0, _i, Me.roof.Height)
-                    g_PVModul.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.Height)
+                For _i As Single = _RoofNull To Math.Max(Me.Width, Me.RoofElemente1.Width + 50) Step tempWidth
+                    g_PVModul.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.Height)
+                    g_PVModul.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.Height)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull To 0 Step -tempWidth
-                    g_PVModul.DrawLine(_Pen, _i, 0, _i, Me.roof.Height)
-                    g_PVModul.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.roof.Height)
+                    g_PVModul.DrawLine(_Pen, _i, 0, _i, Me.RoofElemente1.Height)
+                    g_PVModul.DrawLine(_PenDot, _i + tempWidth / 2, 0, _i + tempWidth / 2, Me.RoofElemente1.Height)
                     _Z += 1
                 Next
                 _Z = 0
-                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.roof.Height) Step tempHeight
-                    g_PVModul.DrawLine(_Pen, 0, _i, Me.roof.Width, _i)
-                    g_PVModul.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.Width, _i + tempHeight / 2)
+                For _i As Single = _RoofNull_Height To Math.Max(Me.Height - 50, Me.RoofElemente1.Height) Step tempHeight
+                    g_PVModul.DrawLine(_Pen, 0, _i, Me.RoofElemente1.Width, _i)
+                    g_PVModul.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
                 _Z = 0
                 For _i As Single = _RoofNull_Height To 0 Step -tempHeight
-                    g_PVModul.DrawLine(_Pen, 0, _i, Me.roof.Width, _i)
-                    g_PVModul.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.roof.Width, _i + tempHeight / 2)
+                    g_PVModul.DrawLine(_Pen, 0, _i, Me.RoofElemente1.Width, _i)
+                    g_PVModul.DrawLine(_PenDot, 0, _i + tempHeight / 2, Me.RoofElemente1.Width, _i + tempHeight / 2)
                     _Z += 1
                 Next
             End If

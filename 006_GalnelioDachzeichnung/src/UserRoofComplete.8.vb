@@ -46,25 +46,25 @@ Partial Public Class UserRoofComplete
         datenDachzeichnung = CType(Me.getDatenDachzeichnung(), Data.Dachzeichnung)
 
         'Vorgabe: Eckposition links unten
-        xStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
+        xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
         ' Bottom left is the default for any start position not listed below. The values are
         ' multiplied by Skalierungsfaktor / swSkalierungsfaktor, so 2 / 4 halves every length.
-        yStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + Me.UserRoofCompleteDataSaveLoad.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
+        yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
 
         Stift = New Pen(Color.Gray)
         Stift.DashStyle = DashStyle.DashDot
 
         ' The sign of each step must point from start to end. A step of 0 never ends the For loop,
         ' and a step with the wrong sign draws no lines.
-        xSchritt = datenDachzeichnung.rotationDXdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-        xEnde = ((Me.UserRoofCompleteDataSaveLoad.distanceFromGround / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
-        ySchritt = datenDachzeichnung.rotationDYdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor) * -1
+        xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+        xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+        ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
         yEnde = 0
 
         'Linienlängen
-        xLaenge = ((Me.UserRoofCompleteDataSaveLoad.distanceFromGround / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
+        xLaenge = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
         ' Line lengths always start at 0 and span the full roof, whatever the start corner.
-        yLaenge = ((Me.UserRoofCompleteDataSaveLoad.skewedLengthTile / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
+        yLaenge = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
 
         eckPosition = CType(datenDachzeichnung.myStartposition, StartPosition)
 
@@ -74,31 +74,31 @@ Partial Public Class UserRoofComplete
             ' Top left: x runs rightwards and y runs downwards to the bottom edge.
             Case StartPosition.LINKSOBEN
 
-                xStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                yStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                xEnde = ((Me.UserRoofCompleteDataSaveLoad.distanceFromGround / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                yEnde = ((Me.UserRoofCompleteDataSaveLoad.skewedLengthTile / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
 
             ' Top right: x runs leftwards down to 0, and y runs downwards.
             Case StartPosition.RECHTSOBEN
 
-                xStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + Me.UserRoofCompleteDataSaveLoad.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                yStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor) * -1
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
                 xEnde = 0
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                yEnde = ((Me.UserRoofCompleteDataSaveLoad.skewedLengthTile / 10) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor))
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
 
             ' Bottom right: both steps are negative, and both loops end at 0.
             Case StartPosition.RECHTSUNTEN
 
-                xStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + Me.UserRoofCompleteDataSaveLoad.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                yStart = (Me.UserRoofCompleteDataSaveLoad.eavesDistance / 2 + Me.UserRoofCompleteDataSaveLoad.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor) * -1
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
                 xEnde = 0
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.UserRoofCompleteDataSaveLoad.Skalierungsfaktor / Me.swSkalierungsfaktor) * -1
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
                 yEnde = 0
 
         End Select
@@ -120,7 +120,7 @@ Partial Public Class UserRoofComplete
     End Sub
 
     Sub SetDachkonstruktion()
-        DirectCast(Me.UserRoofCompleteDataSaveLoad, RoofElemente).SetDachkonstruktion(True)
+        DirectCast(Me.RoofElemente1, RoofElemente).SetDachkonstruktion(True)
     End Sub
 
     Private Sub PunkteScale(ByRef pts() As Drawing.PointF)
@@ -129,7 +129,7 @@ Partial Public Class UserRoofComplete
             For i As Int32 = 0 To pts.Length - 1
                 ' New Drawing.Point takes whole numbers, so each value is rounded before it
                 ' becomes a PointF again: 105 / 10 gives 10, not 10.5.
-                pts(i) = New Drawing.Point(pts(i).X / Me.swSkalierungsfaktor, pts(i).Y / Me.swSkalierungsfaktor)
+                pts(i) = New Drawing.Point(pts(i).X / Me.ScaleFactor, pts(i).Y / Me.ScaleFactor)
             Next
         Catch ex As Exception
             ' After an error, points from the failing index onward stay unscaled.
@@ -167,7 +167,7 @@ Partial Public Class UserRoofComplete
 
     Public Function getDatenDachzeichnung(ByVal p_DatenDachzeichnung As Data.Dachzeichnung, ByVal p_DatenDZfuerUndoSpeichern As Boolean, ByVal p_datenAusUserroofCompleteUebernehmen As Boolean) As Data.Dachzeichnung
 
-        Return UserRoofCompleteDataSaveLoad.getDatenDachzeichnung(p_DatenDachzeichnung, p_DatenDZfuerUndoSpeichern, p_datenAusUserroofCompleteUebernehmen)
+        Return RoofElemente1.getDatenDachzeichnung(p_DatenDachzeichnung, p_DatenDZfuerUndoSpeichern, p_datenAusUserroofCompleteUebernehmen)
 
     End Function
 
@@ -182,16 +182,16 @@ Partial Public Class UserRoofComplete
         If p_DatenDachzeichnung Is Nothing Then Exit Sub
 
         ' Cached panel images are dropped only when some exist.
-        If Me.UserRoofCompleteDataSaveLoad.hatModulbilder Then
-            Me.UserRoofCompleteDataSaveLoad.Modul = Nothing
-            Me.UserRoofCompleteDataSaveLoad.ModulDreieck = Nothing
-            Me.UserRoofCompleteDataSaveLoad.ModulQuer = Nothing
-            Me.UserRoofCompleteDataSaveLoad.ModulDreieckQuer = Nothing
+        If Me.RoofElemente1.hatModulbilder Then
+            Me.RoofElemente1.Modul = Nothing
+            Me.RoofElemente1.ModulDreieck = Nothing
+            Me.RoofElemente1.ModulQuer = Nothing
+            Me.RoofElemente1.ModulDreieckQuer = Nothing
         End If
 
         ' This stays True during the import. It is reset at the end, but not when the corner-point
         ' check exits early.
-        Me.UserRoofCompleteDataSaveLoad.addDBInfo = True
+        Me.RoofElemente1.addDBInfo = True
 
         'UC Info abändern
         Me.setzeDachInfo(p_DatenDachzeichnung)
@@ -208,25 +208,25 @@ Partial Public Class UserRoofComplete
         ' with only the new info and name.
         If p_DatenDachzeichnung.ListeDachEckpunkte Is Nothing OrElse p_DatenDachzeichnung.ListeDachEckpunkte.Count <= 0 Then Exit Sub
 
-        Me.UserRoofCompleteDataSaveLoad.HoleDatenAusDatenDachZeichnung(p_DatenDachzeichnung)
+        Me.RoofElemente1.HoleDatenAusDatenDachZeichnung(p_DatenDachzeichnung)
 
         ' Values are stored times 100, so 12.5 becomes 1250.
-        Me.UserRoofCompleteDataSaveLoad.SkewedLengthTile = p_DatenDachzeichnung.vorversatzInMM * 100
-        Me.UserRoofCompleteDataSaveLoad.DistanceFromGround = p_DatenDachzeichnung.rotationDXdiffInMM * 100
-        Me.UserRoofCompleteDataSaveLoad.EavesDistance = p_DatenDachzeichnung.dachkantenversatzInMM * 100
-        Me.UserRoofCompleteDataSaveLoad.RotationAngleModul = p_DatenDachzeichnung.rotationGrad * 100
+        Me.RoofElemente1.SkewedLengthTile = p_DatenDachzeichnung.vorversatzInMM * 100
+        Me.RoofElemente1.DistanceFromGround = p_DatenDachzeichnung.rotationDXdiffInMM * 100
+        Me.RoofElemente1.EavesDistance = p_DatenDachzeichnung.dachkantenversatzInMM * 100
+        Me.RoofElemente1.RotationAngleModul = p_DatenDachzeichnung.rotationGrad * 100
 
         ' Exact positioning is checked only for data not taken from a template, on an unlocked
         ' roof that has elements.
-        If Not p_DatenDachzeichnung.ausVorlage AndAlso Not Me.UserRoofCompleteDataSaveLoad.gesperrt AndAlso Me.UserRoofCompleteDataSaveLoad.hatElemente Then
+        If Not p_DatenDachzeichnung.ausVorlage AndAlso Not Me.RoofElemente1.gesperrt AndAlso Me.RoofElemente1.hatElemente Then
             checkAlleElementeExaktPositioniert()
         End If
 
-        Me.UserRoofCompleteDataSaveLoad.addDBInfo = False
+        Me.RoofElemente1.addDBInfo = False
 
         setModulElementOpTransparent()
 
-        Me.UserRoofCompleteDataSaveLoad.Refresh()
+        Me.RoofElemente1.Refresh()
     End Sub
 
     Public Overloads Function getPVModulBildHochkant(ByVal p_Zellmaterial As Galnelio.Typ.Zellenmaterial, ByVal p_Zelltechnologie As Galnelio.Typ.Zellen) As Bitmap
@@ -273,7 +273,7 @@ DoFromResourcen:
 
         ' If the call throws, WaitingStatusChanged(False) is never raised.
         RaiseEvent WaitingStatusChanged(True)
-        Me.UserRoofCompleteDataSaveLoad.AddModulQuerOderLaengs(p_hochkant)
+        Me.RoofElemente1.AddModulQuerOderLaengs(p_hochkant)
         RaiseEvent WaitingStatusChanged(False)
 
     End Sub

@@ -30,9 +30,9 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     Public Sub AddModulBaueModulAnLinksOderRechts(ByVal p_links As Boolean, ByVal p_anZahlAnzubauenderModule As Integer)
         If p_links Then
-            Roof.AddModulLinks(p_anZahlAnzubauenderModule)
+            RoofElemente1.AddModulLinks(p_anZahlAnzubauenderModule)
         Else
-            Roof.AddModulRechts(p_anZahlAnzubauenderModule)
+            RoofElemente1.AddModulRechts(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
@@ -41,9 +41,9 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     Public Sub AddModulBaueModulAnObenOderUnten(ByVal p_oben As Boolean, ByVal p_anZahlAnzubauenderModule As Integer)
         If p_oben Then
-            Roof.AddModulOben(p_anZahlAnzubauenderModule)
+            RoofElemente1.AddModulOben(p_anZahlAnzubauenderModule)
         Else
-            Roof.AddModulUnten(p_anZahlAnzubauenderModule)
+            RoofElemente1.AddModulUnten(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
@@ -79,8 +79,8 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     Private Sub UserRoofComplete_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.Visible = False Then
-            Me.Roof.AuswahlAufheben()
-            Me.Roof.Invalidate()
+            Me.RoofElemente1.AuswahlAufheben()
+            Me.RoofElemente1.Invalidate()
         End If
     End Sub
 
@@ -120,20 +120,20 @@ Partial Public Class UserRoofComplete
         If Me.RoofFrame IsNot Nothing Then
             Me.RoofFrame.Enabled = False
         End If
-        If Me.Roof IsNot Nothing Then
-            Me.Roof.Enabled = False
+        If Me.RoofElemente1 IsNot Nothing Then
+            Me.RoofElemente1.Enabled = False
         End If
 
         Me.UpdateFactor(True)
-        Me.Roof.Refresh()
+        Me.RoofElemente1.Refresh()
 
         ' Re-enabled in the same order, after Refresh has finished painting.
         Me.Enabled = True
         If Me.RoofFrame IsNot Nothing Then
             Me.RoofFrame.Enabled = True
         End If
-        If Me.Roof IsNot Nothing Then
-            Me.Roof.Enabled = True
+        If Me.RoofElemente1 IsNot Nothing Then
+            Me.RoofElemente1.Enabled = True
         End If
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class UserRoofComplete
     Private Sub UserRoofComplete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         ' In Strangverschaltung mode every shortcut is ignored, Delete included.
-        If Me.Roof.DachModus = enumDachModus.Strangverschaltung Then
+        If Me.RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
             Exit Sub
         End If
 
@@ -180,7 +180,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     Private Sub RoofFrame_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-        If Me.Roof.DachModus = enumDachModus.Strangverschaltung Then
+        If Me.RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
             Exit Sub
         End If
 

@@ -25,17 +25,17 @@ Namespace Controls
                         ' A width of -1 is derived from the element bitmap, preferring the
                         ' selection bitmap. Example: bitmap width 1000 and NScale 2 give
                         ' 1000/5000*2*100 = 40.
-                        Me.Width = (parentRoofElemente.Bitmap_Sel.Width / 5000.0 * parentRoofElemente.parentRoof.NScale * 100)
+                        Me.Width = (parentRoofElemente.Bitmap_Sel.Width / 5000.0 * parentRoofElemente.parentRoof.ScaleFactor * 100)
                     Else
-                        Me.Width = (parentRoofElemente.Bitmap.Width / 5000.0 * parentRoofElemente.parentRoof.NScale * 100)
+                        Me.Width = (parentRoofElemente.Bitmap.Width / 5000.0 * parentRoofElemente.parentRoof.ScaleFactor * 100)
                     End If
 
                 End If
                 If Me.Height = -1 Then
                     If parentRoofElemente.Bitmap_Sel IsNot Nothing Then
-                        Me.Height = (parentRoofElemente.Bitmap_Sel.Height / 5000.0 * parentRoofElemente.parentRoof.NScale * 100)
+                        Me.Height = (parentRoofElemente.Bitmap_Sel.Height / 5000.0 * parentRoofElemente.parentRoof.ScaleFactor * 100)
                     Else
-                        Me.Height = (parentRoofElemente.Bitmap.Height / 5000.0 * parentRoofElemente.parentRoof.NScale * 100)
+                        Me.Height = (parentRoofElemente.Bitmap.Height / 5000.0 * parentRoofElemente.parentRoof.ScaleFactor * 100)
                     End If
                 End If
 

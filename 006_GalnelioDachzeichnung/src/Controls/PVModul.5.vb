@@ -72,7 +72,7 @@ Namespace Controls
             ' top or left edge counts as not visible. AutoScrollPosition is zero or negative once
             ' scrolled, so subtracting it raises the right and bottom limits by the scrolled
             ' amount.
-            If Me.Left > 0 AndAlso Me.Right < Me.parentRoofElemente.parentRoof.ScrollPanel.ClientRectangle.Width - Me.parentRoofElemente.parentRoof.ScrollPanel.AutoScrollPosition.X AndAlso Me.Bottom < Me.parentRoofElemente.parentRoof.ScrollPanel.ClientRectangle.Height - Me.parentRoofElemente.parentRoof.ScrollPanel.AutoScrollPosition.Y AndAlso Me.Top > 0 Then
+            If Me.Left > 0 AndAlso Me.Right < Me.parentRoofElemente.parentRoof.RoofFrame.ClientRectangle.Width - Me.parentRoofElemente.parentRoof.RoofFrame.AutoScrollPosition.X AndAlso Me.Bottom < Me.parentRoofElemente.parentRoof.RoofFrame.ClientRectangle.Height - Me.parentRoofElemente.parentRoof.RoofFrame.AutoScrollPosition.Y AndAlso Me.Top > 0 Then
 
                 ' In the rack-system layer, a module in range still counts as visible only while
                 ' the parent form is shown.
@@ -292,7 +292,7 @@ Namespace Controls
             For Each myPointF In myPointFs
                 ' Math.Round rounds halves to the nearest even number, so 2.5 becomes 2 and 3.5
                 ' becomes 4.
-                skaliertePointFs.Add(New PointF(CSng(Math.Round(myPointF.X * parentRoofElemente.fScale / 10)), CSng(Math.Round(myPointF.Y * parentRoofElemente.fScale / 10))))
+                skaliertePointFs.Add(New PointF(CSng(Math.Round(myPointF.X * parentRoofElemente.ScaleFactor / 10)), CSng(Math.Round(myPointF.Y * parentRoofElemente.ScaleFactor / 10))))
             Next
 
             gPath.AddPolygon(skaliertePointFs.ToArray)

@@ -61,10 +61,10 @@ Partial Public Class PVModul
                 End If
 
                 If Me.parentRoofElemente.Dachmodus = enumDachModus.Strangverschaltung Then
-                    Dim textSize As SizeF = g.MeasureString("" & (Me.StrangNummerWR + 1).ToString() & "" & (Me.WRNummer + 1).ToString(), New Font("", 13.0F * Me.parentRoofElemente.Zoomfaktor))
+                    Dim textSize As SizeF = g.MeasureString("" & (Me.StrangNummerWR + 1).ToString() & "" & (Me.WRNummer + 1).ToString(), New Font("", 13.0F * Me.parentRoofElemente.ScaleFactor))
                     g.FillRectangle(bgStrang, New Rectangle(New Point(1, 1), New Size(CInt(textSize.Width), CInt(textSize.Height))))
                     g.DrawRectangle(New Pen(colorBsp, 0.5F), New Rectangle(New Point(1, 1), New Size(CInt(textSize.Width), CInt(textSize.Height))))
-                    g.DrawString("" & (Me.StrangNummerWR + 1).ToString() & "" & (Me.WRNummer + 1).ToString(), New Font("", 13.0F * Me.parentRoofElemente.Zoomfaktor), textBrush, New RectangleF(New Point(1, 1), New Size(CInt(Me.Width - m_Penseleted.Width), CInt(Me.Height - m_Penseleted.Width))), sf)
+                    g.DrawString("" & (Me.StrangNummerWR + 1).ToString() & "" & (Me.WRNummer + 1).ToString(), New Font("", 13.0F * Me.parentRoofElemente.ScaleFactor), textBrush, New RectangleF(New Point(1, 1), New Size(CInt(Me.Width - m_Penseleted.Width), CInt(Me.Height - m_Penseleted.Width))), sf)
                 End If
             Else
                 Dim hbNichtGesetzt As HatchBrush = New HatchBrush(HatchStyle.Trellis, colorStrangNotSet, textColor)

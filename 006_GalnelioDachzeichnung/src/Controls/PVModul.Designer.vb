@@ -21,7 +21,7 @@ Partial Public Class PVModul
 
         Dim korrigierteModulflaeche As New List(Of PointF)
         For Each punkt As PointF In punkteListe
-            korrigierteModulflaeche.Add(New PointF(CSng(Math.Round(punkt.X * Me.parentRoofElemente.Massstab / 10)), CSng(Math.Round(punkt.Y * Me.parentRoofElemente.Massstab / 10))))
+            korrigierteModulflaeche.Add(New PointF(CSng(Math.Round(punkt.X * Me.parentRoofElemente.ScaleFactor / 10)), CSng(Math.Round(punkt.Y * Me.parentRoofElemente.ScaleFactor / 10))))
         Next
         modulPfad.AddPolygon(punkteListe.ToArray)
         GetGraphicsPathSkaliert = modulPfad

@@ -1,0 +1,1902 @@
+Imports Galnelio.Dachzeichnung.Controls
+Imports Galnelio.Dachzeichnung.Data
+
+Partial Public Class RoofElemente
+
+    Public Sub AbschliessenModulplatzierung()
+    End Sub
+
+    Public Property ActualModus As Boolean
+
+    Public Function AddRegionModul(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub AddToSelection()
+    End Sub
+
+    Public Sub AktualisiereAnzeige()
+    End Sub
+
+    Public Sub AktualisiereModule()
+    End Sub
+
+    Public Sub AktualisiereRegionen()
+    End Sub
+
+    Public Sub AktualisiereStatus()
+    End Sub
+
+    Public Property AktuelleModulbezeichnung As Object
+
+    Public Property AktuellesKabel As Object
+
+    Public Sub AnfangsverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p1 As Object)
+    End Sub
+
+    Public Property AnschlussDoseGroesse As Single
+
+    Public Property AnzahlGetauschterModule As Integer
+
+    Public Property AnzahlMakierterModule As Integer
+
+    Public Property AnzahlSelektierteAnschlussDosen As Integer
+
+    Public Property AnzahlSelektierteGestelle As Integer
+
+    Public Property AnzahlSelektierteSchienen As Integer
+
+    Public Property AnzeigeRand As Object
+
+    Public Function AreGraphicsPathOfAllModulOnRoof(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Sub AreaRangeHide(ByVal p1 As Object)
+    End Sub
+
+    Public Property AreaZoomSelected As Boolean
+
+    Public Property AufstaenderungAbstandHinten As Single
+
+    Public Property AufstaenderungAbstandVorne As Single
+
+    Public Property AufstaenderungOffset_mm As Single
+
+    Public Property AufstaenderungVersatzOben As Object
+
+    Public Property AufstaenderungVersatzUnten As Object
+
+    Public Function AufstaenderungVorhanden() As Boolean
+        Return False
+    End Function
+
+    Public Property AusgewaehlterStrang As Object
+
+    Public Property AusgewaehlterWechselrichter As Object
+
+    Public Property AusgewaehltesModul As Object
+
+    Public Property AuswahlRechteck As RectangleF
+
+    Public Function AutoScrollAktiv() As Object
+        Return Nothing
+    End Function
+
+    Public Property BauelementEbene As Object
+
+    Public Property BefestigungsBreite As Single
+
+    Public Sub BeginUpdate()
+    End Sub
+
+    Public Property BelegterBereich As RectangleF
+
+    Public Function BerechneRoofTop() As Object
+        Return Nothing
+    End Function
+
+    Public Function BerechneVerschattung() As Object
+        Return Nothing
+    End Function
+
+    Public Property BereichOben_mm As Single
+
+    Public Property BereichUnten_mm As Single
+
+    Public Property Bereich As RectangleF
+
+    Public Function BereinigeRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Sub BereiteStrangverschaltungVor()
+    End Sub
+
+    Public Property Bitmap_Sel As SizeF
+
+    Public Property Bitmap As SizeF
+
+    Public Property BlechAbstand_mm As Single
+
+    Public Property BlechBreite_mm As Single
+
+    Public Property BlechStart_mm As Single
+
+    Public Property BorderWidth As Single
+
+    Public Property BreiteDerPanele As Single
+
+    Public Property BufferedGraphic As Object
+
+    Public Sub BuildContextMenuAnsicht(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuDetailH(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuHindernis(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuMarkerL(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuNeigung(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuPunkt(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuStoerObjektineinemFeld()
+    End Sub
+
+    Public Sub BuildContextMenuStörobjekt(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuVereinfacht(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ButtonDACHLoeschen(ByVal p1 As Object)
+    End Sub
+
+    Public Property CheckForVerschattung As Boolean
+
+    Public Function CheckRoofPoints(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function CheckRoofSurface(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function ChkDachobjektAusserhalbRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Sub CleanupRoofModuleAfterStatikBerechnung()
+    End Sub
+
+    Public Sub ClearModulSelection()
+    End Sub
+
+    Public Sub ClearRoofShape()
+    End Sub
+
+    Public Sub ClearRoof()
+    End Sub
+
+    Public Function CopyMakierterModulToClipBoard() As Object
+        Return Nothing
+    End Function
+
+    Public Sub CreateKabelverbindung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Function CutMakierterModulToClipBoard() As Object
+        Return Nothing
+    End Function
+
+    Public Property DachDaten As Object
+
+    Public Property DachEbene As Object
+
+    Public Property DachHoehe_mm As Single
+
+    Public Sub DachInitialisieren()
+    End Sub
+
+    Public Sub DachKonstruktionsreset()
+    End Sub
+
+    Public Property DachKontextMenue As Object
+
+    Public Property DachKontextMenu As Object
+
+    Public Property DachPfad As Drawing2D.GraphicsPath
+
+    Public Property DachPunktPositionX_Rel As Object
+
+    Public Property DachRechteck As RectangleF
+
+    Public Property DachRegion As Region
+
+    Public Property Dach_Modus As Boolean
+
+    Public Property Dachflaeche As Object
+
+    Public Sub DachkonstruktionUnselectAll()
+    End Sub
+
+    Public Sub DachkonstruktionenAktualisieren(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property DachmodulMasstabAuswahl As Object
+
+    Public Property DachmodulMasstabProzent As Single
+
+    Public Property Dachteil As Object
+
+    Public Sub DeleteAllModules()
+    End Sub
+
+    Public Sub DeleteSelectedModule()
+    End Sub
+
+    Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub DeselektiereAlleStoerobjekte()
+    End Sub
+
+    Public Sub DrawSelectedRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub DrawSpur(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Property DrawingOffset As PointF
+
+    Public Sub DrawnDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property Ebene_Dach As PictureBox
+
+    Public Property Ebene_Module As PictureBox
+
+    Public Property Ebene_Verschattung As PictureBox
+
+    Public Property EbenenGroesse As PictureBox
+
+    Public Sub ElementeAktualisieren()
+    End Sub
+
+    Public Property EmpiricalWidth As Single
+
+    Public Sub EndUpdate()
+    End Sub
+
+    Public Sub EndverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
+
+    Public Sub ErmittleKabel()
+    End Sub
+
+    Public Function ErmittlePlatzierungsbereich() As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function ErzeugeModul(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property ExterneBerechnung As Object
+
+    Public Function FIX_MultipleSelectionOfAModul() As Object
+        Return Nothing
+    End Function
+
+    Public Property FrameAbstandLinks_cm As Single
+
+    Public Property FrameAbstandOben_cm As Single
+
+    Public Property FrameAbstandRechts_cm As Single
+
+    Public Property FrameAbstandUnten_cm As Single
+
+    Public Property FreieDachRegion As Region
+
+    Public Function FromDisplayToPhysical(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property GapSize As Single
+
+    Public Property Geaendert As Boolean
+
+    Public Function GenerateRegionCopy(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property GestellObjekt As Object
+
+    Public Function GetAbstand_mm(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetArrayDachPositionInPixelLeftBottomIsZeroOnModulfield() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetAusgepraegteRegionModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDachPfad() As Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Function GetDachRegion() As Region
+        Return Nothing
+    End Function
+
+    Public Function GetDachausschnitte(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDachzeichnungData(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDatenDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetEbenenRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Function GetEinspeisung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetInvertRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Function GetKabel(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetListeAllerObjekte() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetMarkRectangle() As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function GetModus() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetNachbarAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetPVModulRow(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetPVModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function GetRealRegion() As Region
+        Return Nothing
+    End Function
+
+    Public Function GetRectangleFSichtbarerBereich() As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function GetRegionDachReal() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetRegionFromModulBody(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetRegionPolygon(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property GetRegion As Region
+
+    Public Function GetSchattenFarbe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetSelectedRoofpoint() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetSperrRegion() As Region
+        Return Nothing
+    End Function
+
+    Public Function GetStrangKey(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetTransformationsMatrix() As Object
+        Return Nothing
+    End Function
+
+    Public Property GetUnvalidRegionReal As Object
+
+    Public Property GitGraphik As Object
+
+    Public Property GrundMoniereung As Object
+
+    Public Function HasModulOn(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Sub HidePVModulForm()
+    End Sub
+
+    Public Property HintergrundbildTransparenzProzent As Single
+
+    Public Property HintergrundbildZoomProzent As Single
+
+    Public Property Hintergrundebene As PictureBox
+
+    Public Property HoeheInMM As Single
+
+    Public Sub HorizontAktualisieren(ByVal p1 As Object)
+    End Sub
+
+    Public Sub InvalidateRectangle(ByVal p1 As Object)
+    End Sub
+
+    Public Function IsClosedContourValid(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IsLoaded As Boolean
+
+    Public Function IsLocked() As Boolean
+        Return False
+    End Function
+
+    Public Property IsLoeschModus As Boolean
+
+    Public Property IsNewRoof As Boolean
+
+    Public Function IsPathIntersectingObjects(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IsRegionInsideRoof(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IsRegionIntersectingRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IsReplacingPVModulEinheitenInStrangverschaltung As Boolean
+
+    Public Function IsRoofPointShiftPossible(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IsSelectionLocked() As Boolean
+        Return False
+    End Function
+
+    Public Property IsTauschModus As Boolean
+
+    Public Function IsanschlussdoseVertikalSetzen(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IstAbgeleitet As Boolean
+
+    Public Function IstBereichFrei(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IstBereichInnerhalb(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IstBlechdach(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IstDieseCoordinateInPolygon(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IstDirekteVerbindungMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IstFesteFarbskala As Boolean
+
+    Public Property IstGesperrt As Boolean
+
+    Public Property IstKontextMenuGeteilt As Boolean
+
+    Public Function IstModulPlatzierbar(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function IstModulPositionGueltig(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property KabelBreite As Single
+
+    Public Sub KabelDarstellungAktualisieren()
+    End Sub
+
+    Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property KabelRichtung As Object
+
+    Public Sub KabelSpeichern()
+    End Sub
+
+    Public Sub KabelStrangAnfangAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub KabelStrangEndeAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub KableAnlegenUndVerbinden(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Function Kanten_Punkte_nach_Ausrichtung_um_Offset_korrigiert(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function KeineModuleVorhanden() As Boolean
+        Return False
+    End Function
+
+    Public Property KontaktverbindungRect As RectangleF
+
+    Public Sub KontextmenueErstellen()
+    End Sub
+
+    Public Property Koordinatenebene As Object
+
+    Public Property Laenge_m_Real As Single
+
+    Public Property LattenStart_X As Object
+
+    Public Property ListOfDivisonCount As Integer
+
+    Public Sub LoescheDachnachberechung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub LoescheModule()
+    End Sub
+
+    Public Sub LoescheSelektierteStoerobjekte()
+    End Sub
+
+    Public Sub MakierteModuleSortieren()
+    End Sub
+
+    Public Function MakierungModuleEinzelneAufheben() As Object
+        Return Nothing
+    End Function
+
+    Public Property ManuellesKabel As Object
+
+    Public Sub MarkiereKabel(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub MarkierungEntfernen()
+    End Sub
+
+    Public Property MarkierungsLayer As Object
+
+    Public Property MarkingStrangVerschaltung As Object
+
+    Public Property MassstabX As Object
+
+    Public Property MassstabY As Object
+
+    Public Property Massstabebene As Object
+
+    Public Property MausAbsolutPosition As Object
+
+    Public Property MaxOffsetVerblechungX_cm As Single
+
+    Public Property MaxOffsetVerblechungY_cm As Single
+
+    Public Sub MenueEintraegeHinzufuegen()
+    End Sub
+
+    Public Property Messung As Object
+
+    Public Property MindestAbstand_mm As Single
+
+    Public Sub ModulFelderRasterGrid()
+    End Sub
+
+    Public Sub ModulFieldAbwählen()
+    End Sub
+
+    Public Property ModulID As Integer
+
+    Public Property ModulMarking As Object
+
+    Public Property ModulRasterBereich As RectangleF
+
+    Public Function ModulRasterEntfernen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property ModulTransparenz As Object
+
+    Public Property ModulVerbindungModus As Boolean
+
+    Public Sub ModulZeichnen(ByVal p1 As Object)
+    End Sub
+
+    Public Property Modulansicht As Object
+
+    Public Sub ModulbilderLaden()
+    End Sub
+
+    Public Sub ModuleLaden()
+    End Sub
+
+    Public Function ModulfeldBreite(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function ModulfeldDistanz(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function ModulfeldGleichModulgroesse(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function ModulfeldSchnittpunkte(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function ModulfeldX(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function ModulplatzierungGesperrt() As Boolean
+        Return False
+    End Function
+
+    Public Property Modus As Boolean
+
+    Public Property MouseDownLocation As PointF
+
+    Public Function MoveCoordinatesystemTo(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub MoveSelectedPVDisturbObjects(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property MultFaktor As Single
+
+    Public Sub NachVerschieben()
+    End Sub
+
+    Public Function Naechster_NeueDatenErstellen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub NeuNummerierenModule()
+    End Sub
+
+    Public Sub Neuzeichnen()
+    End Sub
+
+    Public Sub NotifyLanguageChanged()
+    End Sub
+
+    Public Property NullpunktX As Object
+
+    Public Property NullpunktY As Object
+
+    Public Property NumberOfDisturbObjectsSelected As Object
+
+    Public Property OffsetPixel As Single
+
+    Public Property OffsetVerblechungX_cm As Single
+
+    Public Property OffsetVerblechungY_cm As Single
+
+    Public Property Origin_Y As Object
+
+    Public Sub PVmodulUnselectAll()
+    End Sub
+
+    Public Sub PasstAufsDach(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function PfadUeberschneidetSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property PictureBoxDach As PictureBox
+
+    Public Property PictureBoxHintergrund As PictureBox
+
+    Public Property PictureBoxSchatten As PictureBox
+
+    Public Function PixelToMM(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property PlacementNeighbourMeasure As Object
+
+    Public Property Platzierungsbereich As RectangleF
+
+    Public Sub PrepareGestellsystem()
+    End Sub
+
+    Public Function PruefeModulAuswahl(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function PruefeModulPlatzierung(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property PunktEbene As Object
+
+    Public Property Rahmenbreite_cm As Single
+
+    Public Property Rahmenbreite As Single
+
+    Public Sub RaiseDachelementChangedEvent(ByVal p1 As Object)
+    End Sub
+
+    Public Property RandRegion As Region
+
+    Public Property Randabstand As Single
+
+    Public Property RasterHersteller As Object
+
+    Public Property RasterSchlepp As Object
+
+    Public Function RecalcModule() As Object
+        Return Nothing
+    End Function
+
+    Public Sub RecalcRoofEinheit()
+    End Sub
+
+    Public Function RedoMe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub RedrawAll()
+    End Sub
+
+    Public Property ReferenzModul As Object
+
+    Public Sub RefreshGestellsystem()
+    End Sub
+
+    Public Sub RefreshTableLayout()
+    End Sub
+
+    Public Property RegionFreeUnselect As Region
+
+    Public Function RegionIsInRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Sub RemovePVModulsWithWert1(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function RemovePointsFromRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Sub RemoveRoofPoint(ByVal p1 As Object)
+    End Sub
+
+    Public Sub Removeconnection(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ResetMarkRectangle()
+    End Sub
+
+    Public Sub ResetObjekteUnterMaus()
+    End Sub
+
+    Public Sub ResetSelection(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub ResetStatikErgebnis()
+    End Sub
+
+    Public Sub ResizeWidth()
+    End Sub
+
+    Public Property ResizingFactor As Single
+
+    Public Function RoofAufgewaehlt() As Boolean
+        Return False
+    End Function
+
+    Public Sub RoofAusblendungLoeschen()
+    End Sub
+
+    Public Function RoofControlToPVModulToAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function RoofEinlesen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseDown(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseMove(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseUp(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property RoofPointPositionRel As Object
+
+    Public Sub RoofPointUnselectAll()
+    End Sub
+
+    Public Function RoofScale(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property RoofShape As Object
+
+    Public Property RoofTop As RectangleF
+
+    Public Sub RoofpointInfoAktualisieren(ByVal p1 As Object)
+    End Sub
+
+    Public Sub RoofpointsAktualisieren()
+    End Sub
+
+    Public Property RoofpointsSet As Object
+
+    Public Property SEDM_Abstand_vom_Rand As Single
+
+    Public Property SEDM_Abstand_vom_unteren_Rand As Single
+
+    Public Function ScaleRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Function ScaleToPixel(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub SchattenBerechnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SchattenZeichnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Function SeitenansichtMoeglich() As Boolean
+        Return False
+    End Function
+
+    Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub SelectElementsInMarkRectangle()
+    End Sub
+
+    Public Property SelectedDachobjektIndex As Integer
+
+    Public Property SelectedElement As Object
+
+    Public Property SelectedModulID As Integer
+
+    Public Sub SelectedModulShiftEnd(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property SelectedRoofPoints As PointF()
+
+    Public Property SelectionRectangle As RectangleF
+
+    Public Function SendNextRecalcToBack() As Object
+        Return Nothing
+    End Function
+
+    Public Sub SetCenteredModules()
+    End Sub
+
+    Public Sub SetDisturbObjectSelected(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function SetKontactverbindingendpunkt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub SetRoofValid(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetRoofpointLocation(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetRoofpoints(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetScale(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetSchienen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetStatikAnzeige(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetzeDachGeaendert(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetzeKabelmodus(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ShowModulFields()
+    End Sub
+
+    Public Function ShowModulverschiebung(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub ShowRoofpointShift(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub ShowUnselectedDisturbObject(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property ShowVerschiebungsInfo As Boolean
+
+    Public Function SichererAbruf(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property SichtbareModuleAnzahl As Integer
+
+    Public Property SimuBildFrei As PictureBox
+
+    Public Property SizeX As Object
+
+    Public Property SnapToModulRaster As Boolean
+
+    Public Property SparrenAbstand_mm As Single
+
+    Public Property SparrenStaerke_mm As Single
+
+    Public Property SparrenStart_mm As Single
+
+    Public Sub SpracheAnwenden(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SpracheSetzen()
+    End Sub
+
+    Public Property SpurEbene As Object
+
+    Public Property SpurLayer As Object
+
+    Public Property SpurPinsel As Object
+
+    Public Property Strangrichtung As Object
+
+    Public Property StrangverschaltungAktiv As Boolean
+
+    Public Sub StrangverschaltungAktualisieren()
+    End Sub
+
+    Public Property StrangverschaltungAnschlussDosenAuswahl As Object
+
+    Public Property StrangverschaltungKabelAuswahl As Object
+
+    Public Function StrangverschaltungMoeglich() As Boolean
+        Return False
+    End Function
+
+    Public Function TauscheMitUrspruenglichMakiertenModulen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property Toleranz_mm As Single
+
+    Public Property Toleranz As Single
+
+    Public Sub ToogleRoofDesing(ByVal p1 As Object)
+    End Sub
+
+    Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub UPDATEAnzahlKonstruktion()
+    End Sub
+
+    Public Property Ueberstand_mm As Single
+
+    Public Property UnvalidRegion As Region
+
+    Public Sub UpdateDachRegion()
+    End Sub
+
+    Public Sub UpdateDachobjektAuswahlControl()
+    End Sub
+
+    Public Sub UpdateModulAnzahl()
+    End Sub
+
+    Public Sub UpdateModulAuswahl()
+    End Sub
+
+    Public Sub UpdateModulListe()
+    End Sub
+
+    Public Sub UpdatePVModulZusammengehoerigeListe()
+    End Sub
+
+    Public Sub UpdatePunkt2Punkt()
+    End Sub
+
+    Public Sub UpdateScreen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub UpdateSelectionStatus()
+    End Sub
+
+    Public Sub UpdateStatikEingaben()
+    End Sub
+
+    Public Sub UpdateStrangVerschaltung()
+    End Sub
+
+    Public Sub UpdateVerschattungPVModul(ByVal p1 As Object)
+    End Sub
+
+    Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub UpdateZeichnung()
+    End Sub
+
+    Public Sub VerbindungDirektErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
+    End Sub
+
+    Public Sub VerbindungNachObenErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
+    End Sub
+
+    Public Sub VerbindungWaagerechtErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Property VerblechungOffsetLinks As Single
+
+    Public Property VerblechungOffsetOben As Single
+
+    Public Property VerblechungOffsetRechts As Single
+
+    Public Property VerblechungOffsetUnten As Single
+
+    Public Sub VerkabelungsEbeneVorbereiten()
+    End Sub
+
+    Public Sub VerschattungAktualisieren(ByVal p1 As Object)
+    End Sub
+
+    Public Sub VorVerschieben()
+    End Sub
+
+    Public Sub VorbereitenModulplatzierung()
+    End Sub
+
+    Public Property ZeichenLayer As Object
+
+    Public Property Zeichenebene As Object
+
+    Public Property Zeichenflaeche As Object
+
+    Public Sub ZeichneAufspannrahmen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub ZeichneAufstaenderung()
+    End Sub
+
+    Public Sub ZeichneDach(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ZeichneKabeltrassen()
+    End Sub
+
+    Public Sub ZeichneModulansicht()
+    End Sub
+
+    Public Sub ZeichneModuleUndKabelNeu()
+    End Sub
+
+    Public Sub ZeichneStraenge()
+    End Sub
+
+    Public Sub ZeichneStrangLegende()
+    End Sub
+
+    Public Sub ZeichneWechselrichter()
+    End Sub
+
+    Public Sub ZeichnungAktualisieren()
+    End Sub
+
+    Public Function Zeichnung_XML_updateTabelleVonZFADateiMitFaktuellemCode(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property Zeichung2D_Size_px As Single
+
+    Public Property Zeichung2D_Sqm_cm As Single
+
+    Public Function ZeigeAuswahlrahmen(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub ZoomFeldAuswaehlen()
+    End Sub
+
+    Public Property ZoomHandVerschiebung As PointF
+
+    Public Property _StrangAendernSelectMarkedKabel As Object
+
+    Public Sub addKabelBetweenTwoAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub addModulAtPosition(ByVal p1 As Object)
+    End Sub
+
+    Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub aktualisiereDachModus(ByVal p1 As Object)
+    End Sub
+
+    Public Sub aktualisiereKabelAnzeige()
+    End Sub
+
+    Public Sub aktualisiereModulAnzeige()
+    End Sub
+
+    Public Sub aktualisierePowerFormular()
+    End Sub
+
+    Public Sub aktualisiereRaster(ByVal p1 As Object)
+    End Sub
+
+    Public Sub aktualisiereStrangverschaltung()
+    End Sub
+
+    Public Property aktuelleMausPosition As Object
+
+    Public Sub alleModuleEinesWechselrichtersSelectieren(ByVal p1 As Object)
+    End Sub
+
+    Public Property anzahlModuleInReihe As Integer
+
+    Public Property anzahlSelektierteModule As Integer
+
+    Public Sub auswahlAufheben()
+    End Sub
+
+    Public Sub berechneZusammengefassteModulfelder()
+    End Sub
+
+    Public Property blechdachProfil As Object
+
+    Public Property breiteDachkonstruktion As Single
+
+    Public Sub buildContextMenuStrangverschaltungPVModul(ByVal p1 As Object)
+    End Sub
+
+    Public Sub buildContextMenuStrangverschaltungStrang(ByVal p1 As Object)
+    End Sub
+
+    Public Sub changeKabelColorBySelectionAndCreation()
+    End Sub
+
+    Public Property checkContextMenu As Boolean
+
+    Public Function checkWrStrang_Key(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Sub clearDachobject()
+    End Sub
+
+    Public Sub clearLists()
+    End Sub
+
+    Public Sub clearMarkingRect(ByVal p1 As Object)
+    End Sub
+
+    Public Sub clearVerschattung()
+    End Sub
+
+    Public Property cmTOpx As Object
+
+    Public Property cm_breite_wiederholung As Single
+
+    Public Property cm_hoehe_wiederholung As Single
+
+    Public Function cm_pro_Pixel(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function copyAndPasteObjekt(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub copyAndPasteStoerobjekt(ByVal p1 As Object)
+    End Sub
+
+    Public Function createAddIn(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function createPVModulColor(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property dachZeichnung As Object
+
+    Public Sub deSelectAnschlussDosenUndKabel()
+    End Sub
+
+    Public Property decAnschlussDoseAbstandDurchmesser As Single
+
+    Public Sub deleteAllModulFields()
+    End Sub
+
+    Public Sub deleteKabel(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub deleteSelectedKabel(ByVal p1 As Object)
+    End Sub
+
+    Public Sub deleteSelectedRoofElement()
+    End Sub
+
+    Public Sub deleteSelectetModulField()
+    End Sub
+
+    Public Sub deselectAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property dickePVModulmitZoom As Single
+
+    Public Function draggedOverGraphics(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub entferneAnschlussDoseAusSelektion(ByVal p1 As Object)
+    End Sub
+
+    Public Function entferneModulAusErstemStrang(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p1 As Object)
+    End Sub
+
+    Public Function generateDachzeichnungPositions(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property gesamtBreite As Single
+
+    Public Function getAnschlussDoseFuerModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getAnschlussDoseMitID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getAnschlussDosePVModulVonModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getAnschlussDosePVModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub getAnschlussDoseZuModulOben(ByVal p1 As Object)
+    End Sub
+
+    Public Function getAnzahlKabel() As Integer
+        Return 0
+    End Function
+
+    Public Function getAnzahlSelectedModule() As Integer
+        Return 0
+    End Function
+
+    Public Function getAufstaenderung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getAuslegungsrichtungDerReihe() As Object
+        Return Nothing
+    End Function
+
+    Public Function getAzimuth() As Object
+        Return Nothing
+    End Function
+
+    Public Function getBitmap() As Object
+        Return Nothing
+    End Function
+
+    Public Property getBoundsAsRectangleF As RectangleF
+
+    Public Property getCheckPasteModeOnly As Object
+
+    Public Function getDachDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getDachRegion_cm() As Object
+        Return Nothing
+    End Function
+
+    Public Function getDachmodulIstHochkant(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getDachmodus As Boolean
+
+    Public Function getDachzeichnungDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getElementUeberID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getFreieRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Property getGapBottom As Object
+
+    Public Property getGapLeft As Object
+
+    Public Property getGapRight As Object
+
+    Public Property getGapTop As Object
+
+    Public Property getGlobaleGroesenaenderunggX As Object
+
+    Public Property getGlobaleGroesenaenderunggY As Object
+
+    Public Function getHoeheDachElementBySparrenIDinM(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getHoeheDachElementStartinM() As Object
+        Return Nothing
+    End Function
+
+    Public Function getIDvonPVModul_FromPVModulID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getKabelVonKabelelement(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getLinienbreite As Single
+
+    Public Function getModulAnhandID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulControl(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulEckpunkt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulePerAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getOTWDrawingPen As Pen
+
+    Public Property getOffsetGraphicsPathVorhandenerObjekteAmDach_mm As Single
+
+    Public Property getOuterRectOffset As RectangleF
+
+    Public Function getPVModulByID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getPVModulByName(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getPVModulMitID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Function getPVModuleMitAnschlussDoseId(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getPixelProsm_x() As Object
+        Return Nothing
+    End Function
+
+    Public Function getQuerlatteArt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getRahmenbreite() As Object
+        Return Nothing
+    End Function
+
+    Public Function getReferenzDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getSelectedModulCount() As Integer
+        Return 0
+    End Function
+
+    Public Function getSelectedModuleValidRegion() As Region
+        Return Nothing
+    End Function
+
+    Public Function getSelectedRaceway() As Object
+        Return Nothing
+    End Function
+
+    Public Function getSelektiertePVModuleGraphicsPath(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Function getSelektiertesObjektRect() As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function getValidRegionOhneSelektierteModule(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getXMax As Object
+
+    Public Property getXMin As Object
+
+    Public Property getYMax As Object
+
+    Public Property getYMin As Object
+
+    Public Function gibModus() As Object
+        Return Nothing
+    End Function
+
+    Public Function gibScrollContainer() As Object
+        Return Nothing
+    End Function
+
+    Public Property hasChanged As Boolean
+
+    Public Property hasLastMouseActionOnlyMoved As Boolean
+
+    Public Property i_Ruhepunkt As Object
+
+    Public Sub initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub initialisiereAnschlussDoseAlsEndPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Function isAnschlussdosenClockwise(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isEbene() As Boolean
+        Return False
+    End Function
+
+    Public Property isFlachdach As Boolean
+
+    Public Function isInMarkedArea(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isIntersect(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isKabelAnfang(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isKabelEnde(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isNotConnectedToPoint(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property isStrangVerschaltungActiv As Boolean
+
+    Public Property isVirtuelMode As Boolean
+
+    Public Function istAnschlussDoseSchonAktivierterAnfangsPunkt(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istAusserhalbDach(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property istHintergrundbildGeladen As Boolean
+
+    Public Function istHochformat(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulAnschlussGleicheSeite(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulAnschlussGleicherStrang(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulMontageHochkantMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulMontageNebenDemAnderenModulMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulQuerkant(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulVerkabelt(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModuleAnPosition(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istRestloch(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property istStrangverschaltungAktiv As Boolean
+
+    Public Property istVerschaltungsModus As Boolean
+
+    Public Sub kabelComponentVerschieben()
+    End Sub
+
+    Public Sub kabelDesAktivenModulsAbbrechenUndNeuZeichnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub kabelNachLinksErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachObenErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachRechtsErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachUntenErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub keyControlGraphicsBoolean(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Function klickModusKabelzeichnung() As Object
+        Return Nothing
+    End Function
+
+    Public Sub kontextAnpassen()
+    End Sub
+
+    Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub loescheModulfelder(ByVal p1 As Object)
+    End Sub
+
+    Public Property m_AnschlusskabelueberhangEnde As Single
+
+    Public Property m_Anschlusskabelueberhang As Single
+
+    Public Property m_PixelProM As Object
+
+    Public Property m_moduleAbstand As Single
+
+    Public Function manageLastDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property markierterBereich As RectangleF
+
+    Public Property mausmodusAuswahl As Object
+
+    Public Property maximalAnbauenAktiv As Boolean
+
+    Public Sub naechstenKabelpunktSelektieren()
+    End Sub
+
+    Public Sub naechstesElementSelektieren()
+    End Sub
+
+    Public Sub naechstesModulSelektieren()
+    End Sub
+
+    Public Function objGraphikZeichnung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub onModulAnordnungGeaendert(ByVal p1 As Object)
+    End Sub
+
+    Public Property p_OS As Single
+
+    Public Property p_Offset As Single
+
+    Public Property panelDraw As Object
+
+    Public Property panelOffset As Single
+
+    Public Function pfadeUeberschneidenSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function pictureBoxRoof_MouseDown(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property pnlMainFromRoofElements As Object
+
+    Public Sub pointToRoofPoint(ByVal p1 As Object)
+    End Sub
+
+    Public Property positionInMM As PointF()
+
+    Public Function prüfeVerbindungsHandles() As Boolean
+        Return False
+    End Function
+
+    Public Property pvModulGroesseSkaliertIn_cmHoehe As Single
+
+    Public Property pvModulGroesseSkaliertIn_cm As Single
+
+    Public Property raster As Object
+
+    Public Sub redrawSelection()
+    End Sub
+
+    Public Sub refreshModule()
+    End Sub
+
+    Public Sub removeDisturbObjekt(ByVal p1 As Object)
+    End Sub
+
+    Public Sub removeModul(ByVal p1 As Object)
+    End Sub
+
+    Public Sub reorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function reorderModuleEinesWechselrichters(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub res_InstanceCreateModulliste(ByVal p1 As Object)
+    End Sub
+
+    Public Sub resetAllSelectedModules()
+    End Sub
+
+    Public Sub resetAuswahl()
+    End Sub
+
+    Public Sub reverseReorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property roof_height_cm As Single
+
+    Public Property roof_width_cm As Single
+
+    Public Function saveDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub saveRoofBuffer()
+    End Sub
+
+    Public Sub scapeBorder(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub selectModuls(ByVal p1 As Object, Optional ByVal p2 As Object = Nothing)
+    End Sub
+
+    Public Sub selectedRoofIndexshiftStart(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub selectiereAllePVModules()
+    End Sub
+
+    Public Sub selectionModuleAborted()
+    End Sub
+
+    Public Sub setDruckDisturZone(ByVal p1 As Object)
+    End Sub
+
+    Public Function setGridBase(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub setModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setPVModulActive(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setVertikalOderHorizontalGridOnSelectedDachkonstruktion()
+    End Sub
+
+    Public Sub setZoom(ByVal p1 As Object)
+    End Sub
+
+    Public Sub setzeAufstaenderung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setzeKabelAnfang(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub setzeKabelEnde(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub setzeKabel(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub setzeMarkierung(ByVal p1 As Object)
+    End Sub
+
+    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setzeZoom(ByVal p1 As Object)
+    End Sub
+
+    Public Sub sortiereHorVertKabel(ByVal p1 As Object)
+    End Sub
+
+    Public Property ssDach As Region
+
+    Public Sub strangSelektieren(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property tempMasstab_px_mm As Single
+
+    Public Sub transparentesModul(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property ttDachdaten As Object
+
+    Public Sub unMarkAllPoints()
+    End Sub
+
+    Public Sub updateDatagrid()
+    End Sub
+
+    Public Function warnungWennGestellsystem(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub zeichneModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub zeichneStrangverschaltungNeu(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub zoomen(ByVal p1 As Object)
+    End Sub
+
+End Class

@@ -1,0 +1,413 @@
+Imports Galnelio.Dachzeichnung.Controls
+Imports Galnelio.Dachzeichnung.Data
+
+Partial Public Class UserRoofComplete
+
+    Public Sub AktualisiereAnsicht()
+    End Sub
+
+    Public Sub AktualisiereDach(ByVal p1 As Object)
+    End Sub
+
+    Public Property AnzahlModuleGesamt As Integer
+
+    Public Property ArtDerDachkonstruktion As Object
+
+    Public Property Ausrichtung As Object
+
+    Public Property AutosSroll As Object
+
+    Public Property BildGroesse As Single
+
+    Public Function Bild_Verkleinert(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property BrushBorderPoint As Brush
+
+    Public Property BrushBorder As Brush
+
+    Public Property BrushEinteilung As Brush
+
+    Public Property BrushFlaeche As Brush
+
+    Public Property BrushGrundschieneNichtSelektiert As Brush
+
+    Public Property BrushGrundschieneSelektiert As Brush
+
+    Public Property BrushInvisiablePoint As Brush
+
+    Public Property BrushModulDuenn As Brush
+
+    Public Property BrushModulMikro As Brush
+
+    Public Property BrushModulMono As Brush
+
+    Public Property BrushModulPoly As Brush
+
+    Public Property BrushModulTraegerNichtSelektiert As Brush
+
+    Public Property BrushModulTraegerSelektiert As Brush
+
+    Public Property BrushOutOfRoof As Brush
+
+    Public Property BrushRafterSelected As Brush
+
+    Public Property BrushRafterUnSelected As Brush
+
+    Public Property BrushRoofPointSelected As Brush
+
+    Public Property BrushRoofPointUnSelected As Brush
+
+    Public Property BrushRoof As Brush
+
+    Public Property BrushSelectedBorder As Brush
+
+    Public Property BrushSelectedPoint As Brush
+
+    Public Property BrushUnSelectedBorder As Brush
+
+    Public Property BrushVerblechung As Brush
+
+    Public Property BrushZoneF As Brush
+
+    Public Property BrushZoneG As Brush
+
+    Public Property Brushbackimage As Brush
+
+    Public Function CalculateBucketSize(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property ColorInvert As Color
+
+    Public Property ColorPen As Color
+
+    Public Function ColorSameBrush(ByVal p1 As Object) As Brush
+        Return Nothing
+    End Function
+
+    Public Property ContextMenuStrip_ModuleDrawArea As Object
+
+    Public Property Dachausrichtung As Object
+
+    Public Property Dachbezeichnung As Object
+
+    Public Property Dacheindeckung As Object
+
+    Public Property Dachform As Object
+
+    Public Property Dachinformation As Object
+
+    Public Property DachkonstruktionAnzeigen As Object
+
+    Public Property DachkonstruktionsTyp As Object
+
+    Public Property Dachneigung As Single
+
+    Public Sub Dachsicht_CalculateValues()
+    End Sub
+
+    Public Property Dach As Object
+
+    Public Property Drehwinkel As Single
+
+    Public Property Einstellungen As Object
+
+    Public Property Fusspunkt As Object
+
+    Public Property Gebaeudehoehe As Single
+
+    Public Property GeneratorMontageGestell As Object
+
+    Public Property GeneratorSubSelected As Object
+
+    Public Property GestellElementProdukt As Object
+
+    Public Function Gestellsystem() As Object
+        Return Nothing
+    End Function
+
+    Public Property GetDachart As Object
+
+    Public Function GetModulGroesse_mm(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetModulsize(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property GetNeigung As Single
+
+    Public Function GetRoofpointBrush(ByVal p1 As Object) As Brush
+        Return Nothing
+    End Function
+
+    Public Function HoleGrundrissSatteldach() As Object
+        Return Nothing
+    End Function
+
+    Public Property HooksBrush As Brush
+
+    Public Sub InitUserRoofEditor(ByVal p1 As Object)
+    End Sub
+
+    Public Sub InnerFocus(ByVal p1 As Object)
+    End Sub
+
+    Public Property IsInitialized As Boolean
+
+    Public Property IsLocked As Boolean
+
+    Public Property IsRandBearbeitbar As Boolean
+
+    Public Property IstFlachdach As Boolean
+
+    Public Property Lattenabstand As Single
+
+    Public Property ModulGestell As Object
+
+    Public Function ModulGroesse(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property ModulMontage As Object
+
+    Public Property ModulsBrush As Brush
+
+    Public Property Montage As Object
+
+    Public Property Neigung_Grad As Single
+
+    Public Property Neigungswinkel As Single
+
+    Public Property ObjektGroesse As Single
+
+    Public Property Origin_X As Object
+
+    Public Property PVAusrichtung As Object
+
+    Public Function PVModulSize(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property PfeilAnzeigen As Object
+
+    Public Property Proj_nVerschattetHaufigkeit As Object
+
+    Public Property ProjektID As Integer
+
+    Public Property Projekt As Object
+
+    Public Property RandLEDModul As Object
+
+    Public Sub Repaint(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ResetAnsichtAuf0()
+    End Sub
+
+    Public Property RoofAngle As Object
+
+    Public Property RoofBrush As Brush
+
+    Public Property ScaleFaktorUnterdachAussparung As Single
+
+    Public Property SchattenIndex As Integer
+
+    Public Sub SeitenansichtEinblenden()
+    End Sub
+
+    Public Property SelectActualRoofPolygon As Object
+
+    Public Property ShowDachkonstruktion As Boolean
+
+    Public Property ShowDetails As Boolean
+
+    Public Property ShowGrid As Boolean
+
+    Public Sub ShowRaster(ByVal p1 As Object)
+    End Sub
+
+    Public Property ShowRoofpointInfo As Boolean
+
+    Public Sub ShowZiegelRaster(ByVal p1 As Object)
+    End Sub
+
+    Public Property SnaplinesRefreshed As Boolean
+
+    Public Property Spacing As Object
+
+    Public Property Sparrenabstand As Single
+
+    Public Property Statikberechnung As Object
+
+    Public Property Statik As Object
+
+    Public Property StiftDicke As Object
+
+    Public Sub StrangVerschaltungAktualisieren()
+    End Sub
+
+    Public Property SumWaste_mm As Single
+
+    Public Property SumWidth_mm As Single
+
+    Public Sub UpdateStatus()
+    End Sub
+
+    Public Sub UseRaster(ByVal p1 As Object)
+    End Sub
+
+    Public Property Verschattung As Object
+
+    Public Property Verschiebung As PointF
+
+    Public Property X_Obj As Object
+
+    Public Property Zeichenflaeche As Object
+
+    Public Property Zeichnungsgroesse As SizeF
+
+    Public Property ZeigeGenordetesDach As Boolean
+
+    Public Property ZeigeGespiegeltesDach As Boolean
+
+    Public Sub aktualisierePVModul(ByVal p1 As Object)
+    End Sub
+
+    Public Property anzahlMPPTverschattungFrei_ist As Integer
+
+    Public Sub checkAlleElementeExaktPositioniert()
+    End Sub
+
+    Public Function checkRoofpointAreas() As Boolean
+        Return False
+    End Function
+
+    Public Function createAddIn(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property dachGroesse As SizeF
+
+    Public Property dachModus As Boolean
+
+    Public Sub displayModulhinzufuegen_Click()
+    End Sub
+
+    Public Property eigenschaft As Object
+
+    Public Function ermittleWechselrichterKonfiguration(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function everythingNeedsRecalc() As Object
+        Return Nothing
+    End Function
+
+    Public Property getBrushEckbereich As Brush
+
+    Public Property getBrushQuerschieneSelected As Brush
+
+    Public Property getBrushQuerschieneUnselected As Brush
+
+    Public Function getBrushRafterpunkt(ByVal p1 As Object, ByVal p2 As Object) As Brush
+        Return Nothing
+    End Function
+
+    Public Property getBrushRandbereich As Brush
+
+    Public Property getBrushSchieneSelected As Brush
+
+    Public Property getBrushSchieneUnselected As Brush
+
+    Public Property getDachelemente As Object
+
+    Public Property getDachkonstruktionsart As Object
+
+    Public Property getDachkonstruktion As Object
+
+    Public Property getFactorRoofcoordinateSystemMasstabForkeepingNotWholeContentInMinZoom As Single
+
+    Public Property getMaxDistanceY As Object
+
+    Public Function getModulGroesse(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getPrimaerSystem As Object
+
+    Public Property getProjDachausrichtung_azimut As Object
+
+    Public Property getProjDachneigung As Single
+
+    Public Property getRoofLayoutCheckSum As Object
+
+    Public Property getTypeDachkonstruktion As Object
+
+    Public Property getroofarea As Object
+
+    Public Property hasPfettendach As Boolean
+
+    Public Property hatDkSeitenansicht As Boolean
+
+    Public Function isPvPlanerModus() As Boolean
+        Return False
+    End Function
+
+    Public Property isTrapeze As Boolean
+
+    Public Function isVorschau() As Boolean
+        Return False
+    End Function
+
+    Public Property istDachVeraendert As Boolean
+
+    Public Property istModulbelegungGeaendert As Boolean
+
+    Public Property kabelModus As Boolean
+
+    Public Property kwpDcMaxNeu As Object
+
+    Public Property mounting As Object
+
+    Public Property moveInTilesBool As Object
+
+    Public Property plainAzimuth As Object
+
+    Public Property relationToInner As Object
+
+    Public Sub resetDachelemente()
+    End Sub
+
+    Public Property roofCovering As Object
+
+    Public Property roofPerspektive As Object
+
+    Public Property roofRotation As Object
+
+    Public Property roofType As Object
+
+    Public Sub setModulElementOpTransparent()
+    End Sub
+
+    Public Sub setzeDachInfo(ByVal p1 As Object)
+    End Sub
+
+    Public Sub tasteSenden(ByVal p1 As Object)
+    End Sub
+
+    Public Property tempDach As Object
+
+    Public Property userOffset_upperLeft_IN_PIXEL As PointF
+
+    Public Property verz_x As Object
+
+    Public Property zoomStandart As Single
+
+    Public Sub zoomen(ByVal p1 As Object)
+    End Sub
+
+End Class
