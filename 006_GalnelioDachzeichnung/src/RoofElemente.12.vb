@@ -26,10 +26,10 @@ Partial Class RoofElemente
         Dim m_parentSize As Size
 
         'm_X_Width = width der Kontrolle Roof nach der Größen-Resize-Änderung
-        m_X_Width = (position.X - RoofpointSize / 2.0F - m_OffsetXTemp_cm) / ScaleFactor - Me.Origin_cm.X
+        m_X_Width = (position.X - RoofpointSize_px / 2.0F - m_OffsetXTemp_cm) / ScaleFactor - Me.Origin_cm.X
 
         'm_Y_Height = height der Kontrolle Roof nach der Größen-Resize-Änderung
-        m_Y_Height = Me.Origin_cm.Y - (position.Y - RoofpointSize / 2.0F - m_OffsetYTemp_cm) / ScaleFactor
+        m_Y_Height = Me.Origin_cm.Y - (position.Y - RoofpointSize_px / 2.0F - m_OffsetYTemp_cm) / ScaleFactor
 
         ' A negative width means the corner was dragged left of the origin. The roof grows by the
         ' overshoot beyond the previous one. Example: width 500, X -10, old 0 gives 510 and old

@@ -338,10 +338,10 @@ Partial Public Class RoofElemente
         ' If the Y span fits, the points are shifted so the largest Y lands at Height -
         ' RoofpointSize/2. Example: Height 400, RoofpointSize 10, MaxY 300, minY -20 gives an
         ' offset of 400 - 5 - 320 + 20 = 95, so Y runs from 75 to 395.
-        If MaxY - minY < parentRoof.Parent.Height - RoofpointSize / 2 Then
-            m_OffsetYTemp_cm = CInt(parentRoof.Parent.Height - RoofpointSize / 2 - (MaxY - minY) - minY)
+        If MaxY - minY < parentRoof.Parent.Height - RoofpointSize_px / 2 Then
+            m_OffsetYTemp_cm = CInt(parentRoof.Parent.Height - RoofpointSize_px / 2 - (MaxY - minY) - minY)
         ElseIf minY < 0 Then
-            m_OffsetYTemp_cm = CInt(-minY + RoofpointSize / 2)
+            m_OffsetYTemp_cm = CInt(-minY + RoofpointSize_px / 2)
         Else
             ' Here minY is 0, so the offset is 0.
             m_OffsetYTemp_cm = CInt(-minY)
@@ -350,7 +350,7 @@ Partial Public Class RoofElemente
         ' Negative X values are shifted so the leftmost point sits at RoofpointSize/2. Points that
         ' are all non-negative keep their X.
         If MinX < 0 Then
-            m_OffsetXTemp_cm = CInt(-MinX + RoofpointSize / 2)
+            m_OffsetXTemp_cm = CInt(-MinX + RoofpointSize_px / 2)
         Else
             m_OffsetXTemp_cm = 0
         End If

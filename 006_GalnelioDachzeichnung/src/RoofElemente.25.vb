@@ -101,7 +101,7 @@ Partial Public Class RoofElemente
                                                Me,
                                                CDec(Width / 2.0F + m_OffsetXTemp_cm),
                                                CDec(Width / 2.0F + GetKabelOffsetPixel()),
-                                               CDec(m_ScaleFactor / parentRoof.GetScale),
+                                               CDec(m_ScaleFactor / parentRoof.ScaleFactor),
                                                enumAnlegeArtDesKabels.Benutzerdefiniert,
                                                enumFormDesKabels.Sonderform))
                             ' The box is linked to the cable just added by reading it back as the
@@ -175,7 +175,7 @@ Partial Public Class RoofElemente
 
                 If Not m_ModulUnterMaus Is Nothing Then
                     If Not IsControlKeyPressed() Then
-                        DeselectAllModule()
+                        DeselectAllModul()
                     End If
                     m_ModulUnterMaus.Aktivieren()
 

@@ -95,7 +95,7 @@ Partial Public Class RoofElemente
         roofpointSquareSide = m_RoofpointsControls(Me.m_SelectedRoofpointID).SquareSide
 
         If Not (newLocation.X < 0) AndAlso Not (newLocation.Y < 0) Then
-            If newLocation.X + Me.RoofPointSize / 2 <> newPoints(Me.m_SelectedRoofpointID).X Or newLocation.Y + Me.RoofPointSize / 2 <> newPoints(Me.m_SelectedRoofpointID).Y Then
+            If newLocation.X + Me.RoofpointSize_px / 2 <> newPoints(Me.m_SelectedRoofpointID).X Or newLocation.Y + Me.RoofpointSize_px / 2 <> newPoints(Me.m_SelectedRoofpointID).Y Then
                 ' The marker's half square side is added to the offset so the point is taken at
                 ' the marker's centre.
                 newPoints(Me.m_SelectedRoofpointID) = New Point(CInt(PixelToMM(newLocation.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(newLocation.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))

@@ -179,13 +179,13 @@ Partial Public Class RoofElemente
 
     ' dynamische Kragarmlängen
     Public Function getKragArmLaengeVonModulFeldIDLinks_cm(ByVal p_FeldID As Integer) As Single
-        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Richtung.Links)
+        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Galnelio.Typ.Richtung.Links)
     End Function
     Public Function getKragArmLaengeVonModulFeldIDOben_cm(ByVal p_FeldID As Integer) As Single
-        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Richtung.Oben)
+        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Galnelio.Typ.Richtung.Oben)
     End Function
     Public Function getKragArmLaengeVonModulFeldIDRechts_cm(ByVal p_FeldID As Integer) As Single
-        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Richtung.Rechts)
+        Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Galnelio.Typ.Richtung.Rechts)
     End Function
     Public Function getKragArmLaengeVonModulFeldIDUnten_cm(ByVal p_FeldID As Integer) As Single
         Return getKragArmLaengeVonModulFeldID_cm(p_FeldID, Galnelio.Typ.Richtung.Unten)
@@ -212,7 +212,7 @@ Partial Public Class RoofElemente
             l_EndDachkonstrukionID = -1
             GetStartIDEndDachkonstrukionOfModulfeld(p_FeldID, l_StartDachkonstruktionID, l_EndDachkonstrukionID)
 
-            If p_Richtung = Richtung.Unten Then
+            If p_Richtung = Galnelio.Typ.Richtung.Unten Then
                 If l_StartDachkonstruktionID <> -1 Then
                     ' A result that is not negative is returned directly, and NaN also passes this
                     ' test. A negative result falls back to the next element (ID + 1).
@@ -229,7 +229,7 @@ Partial Public Class RoofElemente
                     End Try
                 End If
 
-            ElseIf p_Richtung = Richtung.Oben Then
+            ElseIf p_Richtung = Galnelio.Typ.Richtung.Oben Then
                 If l_EndDachkonstrukionID <> -1 Then
                     ' A negative result falls back to the previous element (ID - 1). That result
                     ' is returned as it is, or 0 if the lookup throws.
@@ -251,7 +251,7 @@ Partial Public Class RoofElemente
             l_EndDachkonstrukionID = -1
             GetStartIDEndDachkonstrukionOfModulfeld(p_FeldID, l_StartDachkonstruktionID, l_EndDachkonstrukionID)
 
-            If p_Richtung = Richtung.Links Then
+            If p_Richtung = Galnelio.Typ.Richtung.Links Then
                 If l_StartDachkonstruktionID <> -1 Then
                     ' A negative result falls back to the next element (ID + 1).
                     l_RandIst = CDec(CSng(getHoeheDachElementBySparrenIDinM(l_StartDachkonstruktionID)) - ListeModulFelder.Item(p_FeldID).Left_mm / 10)
@@ -265,7 +265,7 @@ Partial Public Class RoofElemente
                     End Try
                 End If
 
-            ElseIf p_Richtung = Richtung.Rechts Then
+            ElseIf p_Richtung = Galnelio.Typ.Richtung.Rechts Then
                 If l_EndDachkonstrukionID <> -1 Then
                     ' A negative result falls back to the previous element (ID - 1). Unlike Links,
                     ' this adds the start height to the element value.

@@ -149,7 +149,7 @@ Partial Public Class RoofElemente
         Dim scaleFactor As Single
         Dim ro As Single, uu As Single, uo As Single, ul As Single
 
-        scaleFactor = WSCM
+        scaleFactor = ScaleFactor
         ' The roof extents are held in mm; dividing by 10 gives cm, the unit used by the frame
         ' margins and offsets.
         ul = m_RoofLeft_mm / 10
@@ -231,7 +231,7 @@ Partial Public Class RoofElemente
         Dim scaleFactor As Single
         Dim lo As Single, ro As Single, uu As Single, u As Single
 
-        scaleFactor = WSCM
+        scaleFactor = ScaleFactor
         u = m_RoofLeft_mm / 10
         ro = m_RoofRight_mm / 10
         lo = m_RoofTop_mm / 10

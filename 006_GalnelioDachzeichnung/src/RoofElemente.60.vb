@@ -212,7 +212,7 @@ Partial Public Class RoofElemente
             Select Case parentRoof.Dachform
 
                 Case Dachart.FLACHDACH, Dachart.FASSADE
-                    ZEF2D = New Statik.ZoneEinteilungFlachdach(breiteInCm, hoeheInCm, parentRoof.strekfactor, parentRoof.Auflager)
+                    ZEF2D = New Statik.ZoneEinteilungFlachdach(breiteInCm, hoeheInCm, parentRoof.ScaleFactor, parentRoof.Auflager)
 
                     ' The zone object is built before this check. Nothing is drawn when
                     ' Einteilung.Zonen is Nothing.

@@ -79,8 +79,8 @@ Partial Public Class RoofElemente
                         ' Millimetres are divided by 10, offset by half the point size to reach
                         ' its centre, then scaled. Example: X 5000, PunktGroesse 10 and
                         ' ScaleFactor 0.2 give (500 + 5) * 0.2 = 101.
-                        X = CSng(((pointcontrol.positionInMM.X / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetX)
-                        Y = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetY)
+                        X = CSng(((pointcontrol.positionInMM.X / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetX)
+                        Y = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetY)
                         Points.Add(New PointF(X, Y))
                     End If
                 Next
@@ -101,8 +101,8 @@ Partial Public Class RoofElemente
                     Dim X As Single
                     Dim Y As Single
                     If Math.Abs(minY - pointcontrol.positionInMM.Y) <= 2 Then
-                        X = CSng(((pointcontrol.positionInMM.X / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetX)
-                        Y = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetY)
+                        X = CSng(((pointcontrol.positionInMM.X / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetX)
+                        Y = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetY)
                         Points.Add(New PointF(X, Y))
                     End If
                 Next
@@ -124,8 +124,8 @@ Partial Public Class RoofElemente
                 Dim XX As Single
                 Dim YY As Single
                 If Math.Abs(minY - pointcontrol.positionInMM.Y) <= 2 Then
-                    XX = CSng(((pointcontrol.positionInMM.X / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetX)
-                    YY = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.PunktGroesse * 0.5)) * ScaleFactor + p_OffsetY)
+                    XX = CSng(((pointcontrol.positionInMM.X / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetX)
+                    YY = CSng(((pointcontrol.positionInMM.Y / 10) + (Me.RoofpointSize_px * 0.5)) * ScaleFactor + p_OffsetY)
                     Points.Add(New PointF(XX, YY))
                 End If
             Next

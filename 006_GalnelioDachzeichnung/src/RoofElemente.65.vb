@@ -18,10 +18,10 @@ Partial Public Class RoofElemente
     Sub ShowMesswert(ByRef ctrl As Control)
         If m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen AndAlso Dachmodus = enumDachModus.ModulEbene Then
             ' ctrl already shows the same text, so it is not shown again.
-            If ToolTip1.GetToolTip(ctrl).Equals(ToolTip1.GetToolTip(Me)) Then
+            If ToolTipRoofElement.GetToolTip(ctrl).Equals(ToolTipRoofElement.GetToolTip(Me)) Then
                 Return
             End If
-            ToolTip1.Show(ToolTip1.GetToolTip(Me), ctrl)
+            ToolTipRoofElement.Show(ToolTipRoofElement.GetToolTip(Me), ctrl)
             Return
         End If
 
@@ -30,7 +30,7 @@ Partial Public Class RoofElemente
         Dim messpunkt As Point = New Point(CInt((ptn.X - Me.Width / 2 - m_OffsetXTemp_cm - Me.Left) / m_PixelProM), CInt((ptn.Y - Me.Width / 2 - m_OffsetYTemp_cm) / m_PixelProM))
         ' Y is Origin minus point, so upward counts as positive. Example: Origin (100,200) and
         ' point (150,180) give "X: 50 cm / Y: 20 cm".
-        ToolTip1.Show("X: " & CInt(messpunkt.X - Origin_cm.X) & " cm / Y: " & CInt(Origin_cm.Y - messpunkt.Y) & " cm", ctrl)
+        ToolTipRoofElement.Show("X: " & CInt(messpunkt.X - Origin_cm.X) & " cm / Y: " & CInt(Origin_cm.Y - messpunkt.Y) & " cm", ctrl)
         Threading.Thread.Sleep(25)
         Me.Refresh()
     End Sub
@@ -40,59 +40,59 @@ Partial Public Class RoofElemente
     ''' shifted too.
     ''' </summary>
     Private Sub DrawMassstab(pt As Point)
-        g.TranslateTransform(parentRoof.AutoScrollPosition.X, parentRoof.AutoScrollPosition.Y)
+        Me.Graphics.TranslateTransform(parentRoof.AutoScrollPosition.X, parentRoof.AutoScrollPosition.Y)
         ' Scales the start point from the parent's zoom to this panel's zoom around Width/2.
         ' Example: ratio 2, X = 30, Width = 400 gives 260.
         Dim messStart As Point = New Point(CInt(MessStartpoint.X * (Me.ScaleFactor / parentRoof.ScaleFactor) + Me.Width / 2), CInt(MessStartpoint.Y * (Me.ScaleFactor / parentRoof.ScaleFactor) + Me.Width / 2))
 
         Dim str As String = "X: " & cm_pro_Pixel(MessStartpoint.X - (pt.X - Me.Width / 2) / (Me.ScaleFactor / parentRoof.ScaleFactor)) & " cm / Y: " & cm_pro_Pixel(MessStartpoint.Y - (pt.Y - Me.Width / 2) / (Me.ScaleFactor / parentRoof.ScaleFactor)) & " cm"
-        Dim sf As SizeF = g.MeasureString(str, Me.Font)
+        Dim sf As SizeF = Me.Graphics.MeasureString(str, Me.Font)
 
         ' If the start and end points share an axis, the box has no area, so a line is drawn
         ' instead.
         If messStart.X = pt.X Or messStart.Y = pt.Y Then
-            g.DrawLine(Pens.Red, pt.X, pt.Y, messStart.X, messStart.Y)
+            Me.Graphics.DrawLine(Pens.Red, pt.X, pt.Y, messStart.X, messStart.Y)
             If messStart.X > pt.X Then
                 ' The label goes above the point when it fits, otherwise at the point. Min and Max
                 ' keep it inside the panel.
                 If pt.Y >= sf.Height Then
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(pt.Y - sf.Height)))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(pt.Y - sf.Height)))
                 Else
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), pt.Y))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), pt.Y))
                 End If
             ElseIf messStart.X < pt.X Then
                 If pt.Y >= sf.Height Then
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(pt.Y - sf.Height)))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(pt.Y - sf.Height)))
                 Else
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), pt.Y))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), pt.Y))
                 End If
             ElseIf messStart.Y < pt.Y Then
                 If pt.X >= sf.Width Then
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(pt.X - sf.Width), CInt(Math.Max(pt.Y - sf.Height, 0))))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(pt.X - sf.Width), CInt(Math.Max(pt.Y - sf.Height, 0))))
                 Else
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(pt.X, CInt(Math.Max(pt.Y - sf.Height, 0))))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(pt.X, CInt(Math.Max(pt.Y - sf.Height, 0))))
                 End If
             ElseIf messStart.Y > pt.Y Then
                 If pt.X >= sf.Width Then
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(pt.X - sf.Width), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(pt.X - sf.Width), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
                 Else
-                    g.DrawString(str, Me.Font, Brushes.Red, New Point(pt.X, CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
+                    Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(pt.X, CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
                 End If
             Else
-                g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
+                Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
             End If
         ElseIf messStart.X > pt.X And messStart.Y > pt.Y Then
-            g.DrawRectangle(Pens.Red, New Rectangle(pt.X, pt.Y, messStart.X - pt.X, messStart.Y - pt.Y))
-            g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
+            Me.Graphics.DrawRectangle(Pens.Red, New Rectangle(pt.X, pt.Y, messStart.X - pt.X, messStart.Y - pt.Y))
+            Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
         ElseIf messStart.X > pt.X And messStart.Y < pt.Y Then
-            g.DrawRectangle(Pens.Red, New Rectangle(pt.X, messStart.Y, messStart.X - pt.X, pt.Y - messStart.Y))
-            g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Max(pt.Y - sf.Height, 0))))
+            Me.Graphics.DrawRectangle(Pens.Red, New Rectangle(pt.X, messStart.Y, messStart.X - pt.X, pt.Y - messStart.Y))
+            Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Min(pt.X, Me.Width - sf.Width)), CInt(Math.Max(pt.Y - sf.Height, 0))))
         ElseIf messStart.X < pt.X And messStart.Y < pt.Y Then
-            g.DrawRectangle(Pens.Red, New Rectangle(messStart.X, messStart.Y, pt.X - messStart.X, pt.Y - messStart.Y))
-            g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(Math.Max(pt.Y - sf.Height, 0))))
+            Me.Graphics.DrawRectangle(Pens.Red, New Rectangle(messStart.X, messStart.Y, pt.X - messStart.X, pt.Y - messStart.Y))
+            Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(Math.Max(pt.Y - sf.Height, 0))))
         Else
-            g.DrawRectangle(Pens.Red, New Rectangle(messStart.X, pt.Y, pt.X - messStart.X, messStart.Y - pt.Y))
-            g.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
+            Me.Graphics.DrawRectangle(Pens.Red, New Rectangle(messStart.X, pt.Y, pt.X - messStart.X, messStart.Y - pt.Y))
+            Me.Graphics.DrawString(str, Me.Font, Brushes.Red, New Point(CInt(Math.Max(pt.X - sf.Width, 0)), CInt(Math.Min(pt.Y, Me.Height - sf.Height))))
         End If
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Sub setToolTipText(p_text As String)
         If Not (ShowMassstab OrElse m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen) Then
-            ToolTip1.Show(p_text, Me)
+            ToolTipRoofElement.Show(p_text, Me)
         End If
     End Sub
 

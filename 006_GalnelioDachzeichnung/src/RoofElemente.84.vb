@@ -31,7 +31,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me, New Decimal(Me.Width / 2.0F + Me.Left),
+        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me, New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top), New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.Linie)
 
@@ -79,7 +79,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
                                           New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
@@ -123,7 +123,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
                                           New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
@@ -175,7 +175,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
                                           New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
@@ -220,7 +220,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Kabel = New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me,
+        Kabel = New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
                                    New Decimal(Me.Width / 2.0F + Me.Left),
                                    New Decimal(Me.Width / 2.0F + Me.Top),
                                    New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
@@ -256,7 +256,7 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Hauptform, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
                                           New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),

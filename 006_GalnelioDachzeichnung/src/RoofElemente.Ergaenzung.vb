@@ -1899,4 +1899,299 @@ Partial Public Class RoofElemente
     Public Sub zoomen(ByVal p1 As Object)
     End Sub
 
+
+    ''' <summary>Abstand der Kabel zueinander und zur Anschlussdose.</summary>
+    Public Property KabelAbstand_cm As Single
+
+    Public Property RoofPoints As PointF()
+        Get
+            Return m_Points
+        End Get
+        Set(value As PointF())
+            m_Points = value
+        End Set
+    End Property
+
+    Public Function getPoints() As PointF()
+        Return m_Points
+    End Function
+
+    Public ReadOnly Property OffsetX As Integer
+        Get
+            Return m_OffsetXTemp_cm
+        End Get
+    End Property
+
+    Public ReadOnly Property OffsetY As Integer
+        Get
+            Return m_OffsetYTemp_cm
+        End Get
+    End Property
+
+    ''' <summary>Groesse eines Dachpunktes in Pixel bei der aktuellen Skalierung.</summary>
+    Public ReadOnly Property RoofpointSize_px As Single
+        Get
+            Return Me.RoofpointSize_cm * Me.ScaleFactor
+        End Get
+    End Property
+
+    Public Shared Function IsControlKeyPressed() As Boolean
+        Return (Control.ModifierKeys And Keys.Control) = Keys.Control
+    End Function
+
+    Public Property DIRECTMODE As Boolean
+    Public Property ANZEIGEMODUS_SeitenAnsicht As Boolean
+
+    Private Shared Function GetText(ByVal p_TextNr As Integer) As String
+        Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+    End Function
+
+    Private Shared Function getMsg(ByVal p_TextKey As String) As String
+        Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    Private Shared Function MeasureString(ByVal p_Graphic As Graphics, ByVal p_Text As String, ByVal p_Font As Font) As SizeF
+        Return p_Graphic.MeasureString(p_Text, p_Font)
+    End Function
+
+    Private Shared Function ObjectInString(ByVal p_Objekt As Object) As String
+        If p_Objekt Is Nothing Then Return String.Empty
+        Return p_Objekt.ToString()
+    End Function
+
+    ''' <summary>Liest Texte der eingestellten Sprache ueber Schluessel oder Nummer.</summary>
+    Private Class SprachTexte
+        Public Function GetString(ByVal p_TextKey As String) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+        End Function
+        Public ReadOnly Property Item(ByVal p_TextNr As Integer) As String
+            Get
+                Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+            End Get
+        End Property
+    End Class
+
+    Private Shared ReadOnly s_SprachTexte As New SprachTexte()
+
+    Private Shared ReadOnly Property BaseLanguage As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property rResolver As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Language As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Public Sub AddKabelWegpunkt()
+    End Sub
+
+    Public Sub AddKabel(ByVal p1 As Object)
+    End Sub
+
+    Public Property AnzahlAusgewaehlteModule As Integer
+
+    Public Function Ausschneiden() As Object
+        Return Nothing
+    End Function
+
+    Public Property BackgroundImageVirtuellPVModul As Object
+
+    Public Property BackgroundPicture As PictureBox
+
+    Public Property DistanceFromGround As Object
+
+    Public Property EavesDistance As Object
+
+    Public Property Einteilung As Object
+
+    Public Function GetAktivesKabel() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetAnschlussDoseAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetAnzahlSelektierterAnschlussDosen() As Integer
+        Return 0
+    End Function
+
+    Public Function GetDachhakenAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDachkonstruktionAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDachobjektAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetDachpunktAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetKabelOffsetPixel() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetKabelPointAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetModulAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetSchieneAtPosition(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property HasFirst As Boolean
+
+    Public Function HintergrundBild_Load() As Object
+        Return Nothing
+    End Function
+
+    Public Function HoleDatenAusDatenDachZeichnung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property HooksPicture As PictureBox
+
+    Public Property IsDrawing As Boolean
+
+    Public Property ModulDreieckQuer As Object
+
+    Public Property ModulDreieck As Object
+
+    Public Property ModulQuer As Object
+
+    Public Property ModuleSlope_math As Object
+
+    Public Property ModulsPicture As PictureBox
+
+    Public Property Modul As Object
+
+    Public Sub MoveSelectedStructure(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property PictureBoxDrehung As PictureBox
+
+    Public Property PictureBoxGenerator As PictureBox
+
+    Public Sub PlaceModulAt(ByVal p1 As Object)
+    End Sub
+
+    Public Property RoofIndex As Integer
+
+    Public Property RoofSize As Single
+
+    Public Property RoofdisplayModus As Boolean
+
+    Public Property RotationAngleModul As Object
+
+    Public Sub SelectAnschlussDosenInMarkRectangle()
+    End Sub
+
+    Public Sub SelectStrangElements()
+    End Sub
+
+    Public Sub SetElementUnterMaus(ByVal p1 As Object)
+    End Sub
+
+    Public Property ShowModulRaster As Boolean
+
+    Public Function SkaliereRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Property SkewedLengthTile As Object
+
+    Public Property StatikVorhanden As Object
+
+    Public Property ZeichneAusDateiIsGueltig As Object
+
+    Public Property addDBInfo As Object
+
+    Public Function aktualisiereAnsicht() As Object
+        Return Nothing
+    End Function
+
+    Public Function drawRoof() As Object
+        Return Nothing
+    End Function
+
+    Public Function einfuegen() As Object
+        Return Nothing
+    End Function
+
+    Public Property gesperrt As Boolean
+
+    Public Function getDacheckPunkteCM() As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulHoehe() As Object
+        Return Nothing
+    End Function
+
+    Public Property hatElemente As Boolean
+
+    Public Property hatModulbilder As Boolean
+
+    Public Property istStatikUngueltig As Boolean
+
+    Public Function kopieren() As Object
+        Return Nothing
+    End Function
+
+    Public Sub neuSelectiertesElementMerken(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub ruecksetzeKabelSelectiertenstatus(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function seitenansichtAnzeigen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function selectiereAllePVModule() As Object
+        Return Nothing
+    End Function
+
+    Public Function setDacheckPunkteCM(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function setModulHoehe(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function setRoofScale(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    ''' <summary>True, wenn die Position auf der freien Dachflaeche liegt und kein Dachobjekt sie belegt.</summary>
+    Friend Function IstPositionFrei(ByVal p_Position As PointF) As Boolean
+        If m_RoofRegionFree Is Nothing OrElse Not m_RoofRegionFree.IsVisible(p_Position) Then Return False
+        If m_ListeStoerObjekte IsNot Nothing Then
+            For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
+                If objekt.Bounds.Contains(Point.Round(p_Position)) Then Return False
+            Next
+        End If
+        Return True
+    End Function
+
 End Class

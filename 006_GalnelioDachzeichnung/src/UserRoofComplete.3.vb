@@ -99,14 +99,13 @@ Partial Public Class UserRoofComplete
         Set(value As Color)
             m_ColorOutOfRoof = value
             ' The area outside the roof is the drawing panel's own background, so this colour
-            ' is assigned to thisDesigner.DrawingPanel.BackColor and is not painted by this
-            ' control. thisDesigner must already be set when this property is assigned, or the
-            ' setter throws a NullReferenceException.
-            thisDesigner.DrawingPanel.BackColor = m_ColorOutOfRoof
+            ' is assigned to RoofFrame.BackColor and is not painted by this
+            ' control.
+            RoofFrame.BackColor = m_ColorOutOfRoof
 
             ' Unlike the other colour setters, this one repaints through the designer instead
             ' of calling Invalidate on this control.
-            thisDesigner.repaintAll()
+            RoofElemente1.Refresh()
         End Set
     End Property
 

@@ -312,7 +312,7 @@ Partial Public Class UserRoofComplete
 
 
     Public Sub HotKeyHandlung(ByVal HotKeyID As String)
-        Me.RoofElemente1.HotKeyHandlungAusfuehren(HotKeyID)
+        Me.RoofElemente1.HotKeyHandlung(HotKeyID)
     End Sub
 
 
@@ -345,11 +345,11 @@ Partial Public Class UserRoofComplete
             If Me.m_SizeRealInCM.Height > 0 AndAlso Me.m_SizeRealInCM.Width > 0 Then
                 ' The real size wins only when both of its dimensions are positive; otherwise the
                 ' image size in cm is used.
-                m_ScaleFactor = Math.Max((Me.m_SizeRealInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.roofpointSize), _
-                                 ((Me.m_SizeRealInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.roofpointSize))
+                m_ScaleFactor = Math.Max((Me.m_SizeRealInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.RoofpointSize_px), _
+                                 ((Me.m_SizeRealInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.RoofpointSize_px))
             Else
-                m_ScaleFactor = Math.Max((Me.m_SizeInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.roofpointSize), _
-                                 ((Me.m_SizeInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.roofpointSize))
+                m_ScaleFactor = Math.Max((Me.m_SizeInCM.Width) / (Me.RoofFrame.Size.Width - Me.RoofElemente1.RoofpointSize_px), _
+                                 ((Me.m_SizeInCM.Height)) / (Me.RoofFrame.Size.Height - Me.RoofElemente1.RoofpointSize_px))
             End If
 
             If Me.ResizeStart Then

@@ -56,10 +56,10 @@ Partial Public Class UserRoofComplete
             '------------------------------------------------------------------
             'X - Achse beschriften
             '------------------------------------------------------------------
-            Dim cmPix_Width As Single = 100 * (Me.RoofElemente1.Zoom / Me.ScaleFactor) '1m in Pix (Breite)
+            Dim cmPix_Width As Single = 100 * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) '1m in Pix (Breite)
             ' Pixels per metre on screen: 100 cm times Zoom / scale2D, which is pixels per cm.
             ' Example: Zoom 1 and scale2D 2 give 50 px per metre.
-            Dim cmPix_Height As Single = 100 * (Me.RoofElemente1.Zoom / Me.ScaleFactor) '1m in Pix (Höhe)
+            Dim cmPix_Height As Single = 100 * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) '1m in Pix (Höhe)
 
             ' Keeps the starting spacing between 30 and 100 px at any zoom.
             If cmPix_Width < 30 Then
@@ -77,7 +77,7 @@ Partial Public Class UserRoofComplete
             'Wir suchen immer tendentiell den kleinsten Teiler der durch 10 teilbar ist
             'Danach rechnen wir wieder um.
             'Nach oben gehen...
-            While CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.Zoom)) Mod 10 <> 0
+            While CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor)) Mod 10 <> 0
                 ' Raises the spacing one pixel at a time until it covers a whole multiple of 10
                 ' cm, so every label is a round value. Example: at 0.35 px per cm, 30 px is 85.7
                 ' cm and rounds to 86. The loop stops at 35 px, which is exactly 100 cm. The
@@ -88,23 +88,23 @@ Partial Public Class UserRoofComplete
             ' helfe_Width is the step in cm used for the labels. tempWidth converts it back to
             ' pixels, so the ticks sit exactly on those cm values. Example: 100 cm at 0.35 px per
             ' cm gives 35 px.
-            Dim helfe_Width As Integer = CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.Zoom))
-            Dim tempWidth As Single = helfe_Width / (Me.ScaleFactor / Me.RoofElemente1.Zoom)
+            Dim helfe_Width As Integer = CInt(cmPix_Width * (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor))
+            Dim tempWidth As Single = helfe_Width / (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor)
 
-            While CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.Zoom)) Mod 10 <> 0
+            While CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor)) Mod 10 <> 0
                 cmPix_Height += 1
             End While
 
-            Dim helfe_Height As Integer = CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.Zoom))
-            Dim tempHeight As Single = helfe_Height / (Me.ScaleFactor / Me.RoofElemente1.Zoom)
+            Dim helfe_Height As Integer = CInt(cmPix_Height * (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor))
+            Dim tempHeight As Single = helfe_Height / (Me.ScaleFactor / Me.RoofElemente1.ScaleFactor)
 
             'Null setzen
             Dim _Z As Integer = 0
             ' Origin in pixels: half the roof size plus the origin offset in cm converted by Zoom
             ' / scale2D. It is then shifted by the scroll position and OffsetX. AutoScrollPosition
             ' is zero or negative, so scrolling moves the origin left.
-            Dim _RoofNull As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.X * (Me.RoofElemente1.Zoom / Me.ScaleFactor))
-            _RoofNull = _RoofNull + Me.RoofFrame.AutoScrollPosition.X + Me.RoofElemente1.OffsetX
+            Dim _RoofNull As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.X * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
+            _RoofNull = _RoofNull + Me.RoofFrame.AutoScrollPosition.X + Me.RoofElemente1.m_OffsetXTemp_cm
             Dim _Rest As Integer = Math.Max(Me.Width - Me.RoofFrame.Width - 50, Me.RoofElemente1.Width)
             ' sr is the index of the last tick to the right that stays within _Rest. CInt rounds,
             ' so sr is lowered by one when rounding overshot. Example: 200 px of room at 35 px per
@@ -170,7 +170,7 @@ Partial Public Class UserRoofComplete
             'Y - Achse beschriften
             '------------------------------------------------------------------
             _Z = 0
-            Dim _RoofNull_Height As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.Y * (Me.RoofElemente1.Zoom / Me.ScaleFactor)) + Me.RoofElemente1.OffsetY
+            Dim _RoofNull_Height As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.Y * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)) + Me.RoofElemente1.m_OffsetYTemp_cm
             _RoofNull_Height += Me.RoofFrame.AutoScrollPosition.Y
 
             'Oben

@@ -46,25 +46,25 @@ Partial Public Class UserRoofComplete
         datenDachzeichnung = CType(Me.getDatenDachzeichnung(), Data.Dachzeichnung)
 
         'Vorgabe: Eckposition links unten
-        xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+        xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
         ' Bottom left is the default for any start position not listed below. The values are
         ' multiplied by Skalierungsfaktor / swSkalierungsfaktor, so 2 / 4 halves every length.
-        yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
+        yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
 
         Stift = New Pen(Color.Gray)
         Stift.DashStyle = DashStyle.DashDot
 
         ' The sign of each step must point from start to end. A step of 0 never ends the For loop,
         ' and a step with the wrong sign draws no lines.
-        xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-        xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
-        ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
+        xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+        xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
+        ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) * -1
         yEnde = 0
 
         'Linienlängen
-        xLaenge = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+        xLaenge = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
         ' Line lengths always start at 0 and span the full roof, whatever the start corner.
-        yLaenge = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+        yLaenge = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
 
         eckPosition = CType(datenDachzeichnung.myStartposition, StartPosition)
 
@@ -74,31 +74,31 @@ Partial Public Class UserRoofComplete
             ' Top left: x runs rightwards and y runs downwards to the bottom edge.
             Case StartPosition.LINKSOBEN
 
-                xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                xEnde = ((Me.RoofElemente1.distanceFromGround / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
 
             ' Top right: x runs leftwards down to 0, and y runs downwards.
             Case StartPosition.RECHTSOBEN
 
-                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) * -1
                 xEnde = 0
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor))
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                yEnde = ((Me.RoofElemente1.skewedLengthTile / 10) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
 
             ' Bottom right: both steps are negative, and both loops end at 0.
             Case StartPosition.RECHTSUNTEN
 
-                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor)
-                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
+                xStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.distanceFromGround / 10 - datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                yStart = (Me.RoofElemente1.eavesDistance / 2 + Me.RoofElemente1.skewedLengthTile / 10 - datenDachzeichnung.kniestockEckeInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
+                xSchritt = datenDachzeichnung.rotationDXdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) * -1
                 xEnde = 0
-                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.Skalierungsfaktor / Me.ScaleFactor) * -1
+                ySchritt = datenDachzeichnung.rotationDYdiff * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor) * -1
                 yEnde = 0
 
         End Select

@@ -410,4 +410,19 @@ Partial Public Class UserRoofComplete
     Public Sub zoomen(ByVal p1 As Object)
     End Sub
 
+
+    Private Shared Sub LogError(ByVal p_Text As String)
+        System.Diagnostics.Trace.WriteLine(p_Text)
+    End Sub
+
+    Public Property Auflager As Object
+
+    Public Property DachpunkteBearbeitbar As Object
+
+    Public Property DachpunkteVerschiebbar As Object
+
+    Public Property GestellsystemBearbeitbar As Object
+
+    Public Property Modus As Boolean
+
 End Class
