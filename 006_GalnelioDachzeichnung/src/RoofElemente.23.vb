@@ -46,12 +46,12 @@ Partial Public Class RoofElemente
                 ' Zoom keys only act while this panel has focus, so the same keys can work
                 ' elsewhere.
                 If Me.Focused Then
-                    Me.ZoomIn()
+                    Me.zoomIn_ContextMenueClick(Me, EventArgs.Empty)
                 End If
 
             Case HotKeys.ZoomOut
                 If Me.Focused Then
-                    Me.ZoomOut()
+                    Me.zoomOut_ContextMenueClick(Me, EventArgs.Empty)
                 End If
 
             Case HotKeys.ZoomFeldAuswaehlen

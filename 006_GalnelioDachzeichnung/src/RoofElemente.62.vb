@@ -48,7 +48,7 @@ Partial Public Class RoofElemente
         ' This is reset before the event is raised, so the lowest-edge Else branch is used unless
         ' a handler reports a cross-ridge system.
         istQuerZumFirst = False
-        RaiseEvent istGestellsystemAufstaenderungQuerZumFirst(Me, Nothing, istQuerZumFirst, CType(parentRoof.Dach.Gestellsystem, [Interface].Gestellsystem.IGestellsystem))
+        RaiseEvent istGestellsystemAufstaenderungQuerZumFirst(Me, Nothing, istQuerZumFirst, CType(parentRoof.DatenZeichnung.Gestellsystem, [Interface].Gestellsystem.IGestellsystem))
 
         ' If fewer than two edge points match, both stay at (0, 0) and a zero-length line is
         ' drawn.
@@ -60,8 +60,8 @@ Partial Public Class RoofElemente
         ' For cross-ridge systems the orientation picks the edge: 226 to 315 uses the highest Y,
         ' 46 to 135 the lowest. Other orientations match neither inner branch, so both points stay
         ' at the origin.
-        If istQuerZumFirst AndAlso (parentRoof.Dach.Ausrichtung > 225 OrElse parentRoof.Dach.Ausrichtung < 136) Then
-            If parentRoof.Dach.Ausrichtung >= 226 AndAlso parentRoof.Dach.Ausrichtung <= 315 Then
+        If istQuerZumFirst AndAlso (parentRoof.DatenZeichnung.Ausrichtung_grad > 225 OrElse parentRoof.DatenZeichnung.Ausrichtung_grad < 136) Then
+            If parentRoof.DatenZeichnung.Ausrichtung_grad >= 226 AndAlso parentRoof.DatenZeichnung.Ausrichtung_grad <= 315 Then
                 Dim maxY As Decimal = Decimal.MinValue
                 For Each pointControl As Controls.Roofpoint In RoofpointsControls
                     If maxY < pointControl.positionInMM.Y Then
@@ -88,7 +88,7 @@ Partial Public Class RoofElemente
                     prevPoint = Points(0)
                     actPoint = Points(1)
                 End If
-            ElseIf parentRoof.Dach.Ausrichtung >= 46 AndAlso parentRoof.Dach.Ausrichtung <= 135 Then
+            ElseIf parentRoof.DatenZeichnung.Ausrichtung_grad >= 46 AndAlso parentRoof.DatenZeichnung.Ausrichtung_grad <= 135 Then
                 Dim minY As Decimal = Decimal.MaxValue
                 For Each pointControl As Controls.Roofpoint In RoofpointsControls
                     If minY > pointControl.positionInMM.Y Then

@@ -22,7 +22,7 @@ Partial Public Class RoofElemente
 
         Dim aufstaenderungQuerZumFirst As Boolean = False
         ' If no handler sets the flag, it stays False and the south edge is drawn.
-        RaiseEvent istGestellsystemAufstaenderungQuerZumFirst(Me, Nothing, aufstaenderungQuerZumFirst, CType(parentRoof.Dach.Gestellsystem, [Interface].Gestellsystem.IGestellsystem))
+        RaiseEvent istGestellsystemAufstaenderungQuerZumFirst(Me, Nothing, aufstaenderungQuerZumFirst, CType(parentRoof.DatenZeichnung.Gestellsystem, [Interface].Gestellsystem.IGestellsystem))
 
         Dim p_Sued As New PointF(0, 0)
         Dim p_WestNord As New PointF(0, 0)
@@ -37,8 +37,8 @@ Partial Public Class RoofElemente
         ' Only crosswise racking with an orientation above 225 or below 136 draws an east or
         ' west edge. Values up to 45 or from 316 match neither inner branch, so both ends stay
         ' at (0,0).
-        If aufstaenderungQuerZumFirst AndAlso (parentRoof.Dach.Ausrichtung > 225 OrElse parentRoof.Dach.Ausrichtung < 136) Then
-            If (parentRoof.Dach.Ausrichtung >= 226) AndAlso (parentRoof.Dach.Ausrichtung <= 315) Then
+        If aufstaenderungQuerZumFirst AndAlso (parentRoof.DatenZeichnung.Ausrichtung_grad > 225 OrElse parentRoof.DatenZeichnung.Ausrichtung_grad < 136) Then
+            If (parentRoof.DatenZeichnung.Ausrichtung_grad >= 226) AndAlso (parentRoof.DatenZeichnung.Ausrichtung_grad <= 315) Then
                 '#Region "West"
                 Dim max As Decimal = Decimal.MinValue
                 For Each r As Roofpoint In RoofpointsControls
@@ -70,7 +70,7 @@ Partial Public Class RoofElemente
                     p_WestNord = points.Item(1)
                 End If
                 '#End Region
-            ElseIf (parentRoof.Dach.Ausrichtung >= 46) AndAlso (parentRoof.Dach.Ausrichtung <= 135) Then
+            ElseIf (parentRoof.DatenZeichnung.Ausrichtung_grad >= 46) AndAlso (parentRoof.DatenZeichnung.Ausrichtung_grad <= 135) Then
                 '#Region "Ost"
                 Dim min As Decimal = Decimal.MaxValue
                 For Each r As Roofpoint In RoofpointsControls

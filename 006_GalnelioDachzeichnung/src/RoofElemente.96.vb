@@ -331,7 +331,7 @@ Partial Public Class RoofElemente
         RaiseEvent istGestellsystemAufstaenderungQuerZumFirst(Me,
                                            Nothing,
                                            isQuerAufgestaendert,
-                                           Me.parentRoof.ModulGestell)
+                                           Me.parentRoof.DatenZeichnung.Gestellsystem)
         Return isQuerAufgestaendert
     End Function
 

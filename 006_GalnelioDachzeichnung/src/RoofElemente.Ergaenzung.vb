@@ -688,8 +688,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function ModulfeldSchnittpunkte(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Anzahl der anderen Modulfelder, deren Flaeche das Modulfeld mit der ID schneidet.</summary>
+    Public Function ModulfeldSchnittpunkte(ByVal p_ModulfeldID As Integer) As Integer
+        Dim feld As Controls.ModulField = Nothing
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf.ID = p_ModulfeldID Then feld = mf
+        Next
+        If feld Is Nothing Then Return 0
+        Dim anzahl As Integer = 0
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf IsNot feld AndAlso RectangleF.FromLTRB(mf.Left_mm, mf.Top_mm, mf.Right_mm, mf.Bottom_mm).IntersectsWith(RectangleF.FromLTRB(feld.Left_mm, feld.Top_mm, feld.Right_mm, feld.Bottom_mm)) Then anzahl += 1
+        Next
+        Return anzahl
     End Function
 
     Public Function ModulfeldX(ByVal p1 As Object) As Object
@@ -893,7 +903,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property RoofShape As Object
+    Public Property RoofShape As Control
 
     Public Property RoofTop As RectangleF
 
@@ -903,18 +913,25 @@ Partial Public Class RoofElemente
     Public Sub RoofpointsAktualisieren()
     End Sub
 
-    Public Property RoofpointsSet As Object
+    Public Property RoofpointsSet As Boolean
 
     Public Property SEDM_Abstand_vom_Rand As Single
 
     Public Property SEDM_Abstand_vom_unteren_Rand As Single
 
-    Public Function ScaleRegion(ByVal p1 As Object) As Region
-        Return Nothing
+    ''' <summary>Region in Zeichnungseinheiten auf die aktuelle Skalierung gebracht.</summary>
+    Public Function ScaleRegion(ByVal p_Region As Region) As Region
+        Dim skaliert As Region = p_Region.Clone()
+        Using matrix As New Drawing2D.Matrix()
+            matrix.Scale(Me.ScaleFactor, Me.ScaleFactor)
+            skaliert.Transform(matrix)
+        End Using
+        Return skaliert
     End Function
 
-    Public Function ScaleToPixel(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
+    ''' <summary>Laenge in cm in Pixel der aktuellen Skalierung, hoechstens so gross wie der verfuegbare Platz.</summary>
+    Public Function ScaleToPixel(ByVal p_Laenge_cm As Single, ByVal p_Verfuegbar_px As Integer) As Single
+        Return System.Math.Min(p_Laenge_cm * Me.ScaleFactor, p_Verfuegbar_px)
     End Function
 
     Public Sub SchattenBerechnen(ByVal p1 As Object)
@@ -1408,7 +1425,7 @@ Partial Public Class RoofElemente
 
     Public Property getBoundsAsRectangleF As RectangleF
 
-    Public Property getCheckPasteModeOnly As Object
+    Public Property getCheckPasteModeOnly As Boolean
 
     Public Function getDachDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
         Return Nothing
@@ -1685,8 +1702,9 @@ Partial Public Class RoofElemente
     Public Sub keyControlGraphicsBoolean(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
 
-    Public Function klickModusKabelzeichnung() As Object
-        Return Nothing
+    ''' <summary>True, wenn Kabel Punkt fuer Punkt per Klick gezeichnet werden.</summary>
+    Public Function klickModusKabelzeichnung() As Boolean
+        Return Me.parentRoof.ModusKabelZeichnen = enumModusKabelZeichnen.Wegpunkte
     End Function
 
     Public Sub kontextAnpassen()

@@ -108,7 +108,7 @@ Partial Public Class UserRoofComplete
     Public Sub Dachsicht_CalculateValues()
     End Sub
 
-    Public Property Dach As Object
+    
 
     Public Property Drehwinkel As Single
 
@@ -166,7 +166,7 @@ Partial Public Class UserRoofComplete
 
     Public Property Lattenabstand As Single
 
-    Public Property ModulGestell As Object
+    
 
     Public Function ModulGroesse(ByVal p1 As Object) As Object
         Return Nothing
@@ -200,7 +200,7 @@ Partial Public Class UserRoofComplete
 
     Public Property Projekt As Object
 
-    Public Property RandLEDModul As Object
+    Public Property RandLEDModul As RandLEDFeld
 
     Public Sub Repaint(ByVal p1 As Object)
     End Sub
@@ -237,7 +237,8 @@ Partial Public Class UserRoofComplete
 
     Public Property SnaplinesRefreshed As Boolean
 
-    Public Property Spacing As Object
+    ''' <summary>Schrittweite beim Verschieben mit den Pfeiltasten.</summary>
+    Public Property Spacing As Single = 1
 
     Public Property Sparrenabstand As Single
 
@@ -424,5 +425,14 @@ Partial Public Class UserRoofComplete
     Public Property GestellsystemBearbeitbar As Object
 
     Public Property Modus As Boolean
+
+
+    ''' <summary>Randfeld-Auswahl am Dach: meldet, wenn das Feld ausgewaehlt wird.</summary>
+    Public Class RandLEDFeld
+        Public Event LEDFieldSelected As EventHandler
+        Public Sub selectLEDField()
+            RaiseEvent LEDFieldSelected(Me, EventArgs.Empty)
+        End Sub
+    End Class
 
 End Class
