@@ -110,7 +110,7 @@ Partial Public Class RoofElemente
         Dim lt_DachZeichnung As New Galnelio.Dachzeichnung.Data.Dachzeichnung()
         ' The undo snapshot is taken before anything is removed, so the saved step holds the
         ' state prior to deletion.
-        lt_DachZeichnung = CType(GetDatenDachzeichnung(lt_DachZeichnung, True, False), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+        lt_DachZeichnung = CType(toDatenDachzeichnung(lt_DachZeichnung, True, False), Galnelio.Dachzeichnung.Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_LOESCHEN, lt_DachZeichnung)
 
         RaiseEvent WaitingStatusChanged(True)

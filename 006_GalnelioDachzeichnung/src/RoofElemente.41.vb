@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
         Dim myData As New Data.Dachzeichnung
         ' The snapshot is taken before the geometry is copied, so the undo step keeps the old
         ' position and size.
-        myData = GetDachzeichnungData(myData, True, False)
+        myData = toDatenDachzeichnung(myData, True, False)
 
         ' If the new shape is not inside, the geometry is left unchanged and no undo step is
         ' raised, but Name and Hoehe were already copied.

@@ -200,7 +200,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 Dim stromeching As New Data.Dachzeichnung
 
                 'Speicherung einfügen
-                stromeching = CType(Me.getDachDaten(stromeching, True, False), Data.Dachzeichnung)
+                stromeching = CType(Me.toDatenDachzeichnung(stromeching, True, False), Data.Dachzeichnung)
 
                 ' If the add is refused, the method returns False and no work step is recorded.
                 If Me.AddPVDisturbObject(Me.createDachobjektForPasting(p_position, p_pvObject), False) = False Then
@@ -231,7 +231,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
             Dim stromeching As New Data.Dachzeichnung
 
             'Speicherung einfügen
-            stromeching = CType(Me.getDachDaten(stromeching, True, False), Data.Dachzeichnung)
+            stromeching = CType(Me.toDatenDachzeichnung(stromeching, True, False), Data.Dachzeichnung)
 
             If Me.AddPVDisturbObject(Me.createDachobjektForPasting(p_position, Nothing), False) = False Then
                 Return False

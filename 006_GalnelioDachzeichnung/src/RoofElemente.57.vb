@@ -323,7 +323,7 @@ Partial Public Class RoofElemente
         listAllPaths = New List(Of Drawing2D.GraphicsPath)
 
         newDachzeichung = New Data.Dachzeichnung
-        newDachzeichung = CType(GetDachzeichnungData(newDachzeichung, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+        newDachzeichung = CType(toDatenDachzeichnung(newDachzeichung, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
 
         ' The drawing data takes the margins in cm divided by 100, that is in metres; a margin
         ' of 50 cm is stored as 0.5.

@@ -126,7 +126,7 @@ Partial Public Class RoofElemente
             ' The snapshot is taken before AddModul so that undo returns to the roof without the
             ' new module.
             undoRedo = New Data.Dachzeichnung()
-            undoRedo = Me.GetDatenDachzeichnung(undoRedo, True, False)
+            undoRedo = Me.toDatenDachzeichnung(undoRedo, True, False)
 
             RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Typ.ArbeitsSchritte.MODUL_PLATZIEREN, undoRedo)
 
@@ -204,7 +204,7 @@ Partial Public Class RoofElemente
         RaiseEvent WaitingStatusChanged(True)
 
         undoRedo = New Data.Dachzeichnung()
-        undoRedo = Me.GetDatenDachzeichnung(undoRedo, True, False)
+        undoRedo = Me.toDatenDachzeichnung(undoRedo, True, False)
 
         'to make sure that the original state is saved, a undo redo item must be created first.
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Typ.ArbeitsSchritte.MODUL_PLATZIEREN, undoRedo)

@@ -295,7 +295,7 @@ Partial Public Class RoofElemente
 
     Public Sub SpeichereDachDaten()
         Dim dachDaten As Data.Dachzeichnung = New Data.Dachzeichnung()
-        dachDaten = CType(Me.getDachzeichnungDaten(dachDaten, True, False), Data.Dachzeichnung)
+        dachDaten = CType(Me.toDatenDachzeichnung(dachDaten, True, False), Data.Dachzeichnung)
         If dachDaten IsNot Nothing Then
             ' A copy is passed so later edits to the drawing cannot change the saved snapshot.
             ' Nothing is raised when no data comes back.

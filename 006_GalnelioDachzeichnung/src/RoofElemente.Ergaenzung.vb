@@ -356,13 +356,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetDachzeichnungData(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDatenDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function GetEbenenRegion(ByVal p1 As Object) As Region
         Return Nothing
@@ -878,9 +872,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function RoofEinlesen(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1427,9 +1418,6 @@ Partial Public Class RoofElemente
 
     Public Property getCheckPasteModeOnly As Boolean
 
-    Public Function getDachDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getDachRegion_cm() As Object
         Return Nothing
@@ -1441,9 +1429,6 @@ Partial Public Class RoofElemente
 
     Public Property getDachmodus As Boolean
 
-    Public Function getDachzeichnungDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getElementUeberID(ByVal p1 As Object) As Object
         Return Nothing
@@ -1921,30 +1906,9 @@ Partial Public Class RoofElemente
     ''' <summary>Abstand der Kabel zueinander und zur Anschlussdose.</summary>
     Public Property KabelAbstand_cm As Single
 
-    Public Property RoofPoints As PointF()
-        Get
-            Return m_Points
-        End Get
-        Set(value As PointF())
-            m_Points = value
-        End Set
-    End Property
 
-    Public Function getPoints() As PointF()
-        Return m_Points
-    End Function
 
-    Public ReadOnly Property OffsetX As Integer
-        Get
-            Return m_OffsetXTemp_cm
-        End Get
-    End Property
 
-    Public ReadOnly Property OffsetY As Integer
-        Get
-            Return m_OffsetYTemp_cm
-        End Get
-    End Property
 
     ''' <summary>Groesse eines Dachpunktes in Pixel bei der aktuellen Skalierung.</summary>
     Public ReadOnly Property RoofpointSize_px As Single
@@ -2081,9 +2045,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function HoleDatenAusDatenDachZeichnung(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property HooksPicture As PictureBox
 
@@ -2211,5 +2172,39 @@ Partial Public Class RoofElemente
         End If
         Return True
     End Function
+
+
+    ''' <summary>
+    ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
+    ''' oben, relativ zum tiefsten Punkt), dann Dachkonstruktion, Modulfelder, Module, Schienen,
+    ''' Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
+    ''' toDatenDachzeichnung sie schreibt.
+    ''' </summary>
+    Public Sub RoofEinlesen(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
+        If p_DatenDachzeichnung Is Nothing Then Exit Sub
+
+        If p_DatenDachzeichnung.ListeDachEckpunkte IsNot Nothing AndAlso p_DatenDachzeichnung.ListeDachEckpunkte.Count > 0 Then
+            Dim punkte_cm As New List(Of PointF)
+            For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
+                ' 2500 mm nach rechts und 1200 mm nach oben werden (250 cm, -120 cm).
+                punkte_cm.Add(New PointF(eckpunkt.DirektePosition_mm.X / 10.0F, -eckpunkt.DirektePosition_mm.Y / 10.0F))
+            Next
+            Me.Dacheckpunkte_cm = punkte_cm.ToArray()
+        End If
+
+        Me.LeseDachkonstruktionEin(p_DatenDachzeichnung)
+        Me.LeseQuerlattungEin(p_DatenDachzeichnung)
+        Me.LesePVModulFelderEin(p_DatenDachzeichnung)
+        Me.LesePVModuleEin(p_DatenDachzeichnung)
+        Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
+        Me.LeseSchienenEin(p_DatenDachzeichnung)
+        Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
+        Me.LeseBuegelEin(p_DatenDachzeichnung)
+        Me.LeseVerblechungEin(p_DatenDachzeichnung)
+        Me.LeseSchattenEin(p_DatenDachzeichnung)
+        Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
+        Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
+        Me.FehlerhafteModuleEinlesen(p_DatenDachzeichnung)
+    End Sub
 
 End Class

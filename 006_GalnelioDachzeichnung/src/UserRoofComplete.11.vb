@@ -70,10 +70,10 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     Public Function getBrushRoof() As Brush
         ' A background image, when present, takes precedence over the plain roof colour.
-        If Me.Brushbackimage Is Nothing Then
-            Return New SolidBrush(Me.BrushRoof)
+        If Me.TexturRoof Is Nothing Then
+            Return New SolidBrush(Me.ColorRoof)
         Else
-            Return New TextureBrush(Me.Brushbackimage)
+            Return New TextureBrush(Me.TexturRoof)
         End If
     End Function
 
@@ -81,20 +81,20 @@ Partial Public Class UserRoofComplete
         If ColorSameBrush(RoofElemente1) Then
             Return New SolidBrush(ColorInvert)
         Else
-            Return New SolidBrush(Me.BrushBorder)
+            Return New SolidBrush(Me.ColorBorder)
         End If
     End Function
 
 
     Public Function getBrushOutOfRoof() As Brush
-        Return New SolidBrush(Me.BrushOutOfRoof)
+        Return New SolidBrush(Me.ColorOutOfRoof)
     End Function
 
     Public Function getBrushZoneF() As Brush
-        Return New SolidBrush(Me.BrushZoneF)
+        Return New SolidBrush(Me.ColorZoneF)
     End Function
     Public Function getBrushZoneG() As Brush
-        Return New SolidBrush(Me.BrushZoneG)
+        Return New SolidBrush(Me.ColorZoneG)
     End Function
     Public Function getBrushPVModule(ByVal p_Zellmaterial As Galnelio.Typ.Zellenmaterial, p_Zelltypen As Galnelio.Typ.Zellen) As Brush
         ' CIS always draws with the thin-film colour. Any material other than SILIZIUM or CIS, and
@@ -103,18 +103,18 @@ Partial Public Class UserRoofComplete
             Case Zellenmaterial.SILIZIUM
                 Select Case p_Zelltypen
                     Case Zellen.MIKROKRISTALLIEN
-                        Return New SolidBrush(Me.BrushModulMikro)
+                        Return New SolidBrush(Me.ColorPVModuleCIS)
                     Case Zellen.POLYKRISTALLIEN
-                        Return New SolidBrush(Me.BrushModulPoly)
+                        Return New SolidBrush(Me.ColorPVModulePolykristalline)
                     Case Zellen.DUENNFILM
-                        Return New SolidBrush(Me.BrushModulDuenn)
+                        Return New SolidBrush(Me.ColorPVModuleCIS)
                     Case Else
-                        Return New SolidBrush(BrushModulMono)
+                        Return New SolidBrush(ColorPVModuleMonokristalline)
                 End Select
             Case Zellenmaterial.CIS
-                Return New SolidBrush(Me.BrushModulDuenn)
+                Return New SolidBrush(Me.ColorPVModuleCIS)
             Case Else
-                Return New SolidBrush(BrushModulMono)
+                Return New SolidBrush(ColorPVModuleMonokristalline)
         End Select
     End Function
     Public Function getBrushRafter(ByVal p_Selected As Boolean) As Brush
@@ -125,20 +125,20 @@ Partial Public Class UserRoofComplete
             Return New SolidBrush(ColorInvert)
         Else
             If p_Selected = True Then
-                Return New SolidBrush(Me.BrushRafterSelected)
+                Return New SolidBrush(Me.ColorRafterSelected)
             Else
-                Return New SolidBrush(BrushRafterUnSelected)
+                Return New SolidBrush(ColorRafterUnSelected)
             End If
         End If
     End Function
     Public Function getBrushRafterPointUnSelected() As Brush
-        Return New SolidBrush(Me.BrushBorderPoint)
+        Return New SolidBrush(Me.ColorRafterPointUnSelected)
     End Function
     Public Function getBrushRafterPointSelected() As Brush
-        Return New SolidBrush(Me.BrushSelectedPoint)
+        Return New SolidBrush(Me.ColorRafterPointSelected)
     End Function
     Public Function getBrushRafterPointInvisiable() As Brush
-        Return New SolidBrush(Me.BrushInvisiablePoint)
+        Return New SolidBrush(Me.ColorRafterPointInvisible)
     End Function
 
     Public Function getBrushRafterPoint(ByVal p_Active As Boolean, ByVal p_Selected As Boolean) As Brush
@@ -160,27 +160,27 @@ Partial Public Class UserRoofComplete
             Return New SolidBrush(ColorInvert)
         Else
             If p_Selected Then
-                Return New SolidBrush(Me.BrushSelectedBorder)
+                Return New SolidBrush(Me.ColorRoofbeamSelected)
             Else
-                Return New SolidBrush(Me.BrushUnSelectedBorder)
+                Return New SolidBrush(Me.ColorRoofbeamUnSelected)
             End If
         End If
     End Function
 
     Public Function getBrushGrundschieneSelektiert() As Brush
-        Return New SolidBrush(Me.BrushGrundschieneSelektiert)
+        Return New SolidBrush(Me.ColorGrundschieneSelektiert)
     End Function
 
     Public Function getBrushGrundschieneNichtSelektiert() As Brush
-        Return New SolidBrush(Me.BrushGrundschieneNichtSelektiert)
+        Return New SolidBrush(Me.ColorGrundschieneNichtSelektiert)
     End Function
 
     Public Function getBrushModulTraegerSelektiert() As Brush
-        Return New SolidBrush(Me.BrushModulTraegerSelektiert)
+        Return New SolidBrush(Me.ColorModulTraegerSelektiert)
     End Function
 
     Public Function getBrushModulTraegerNichtSelektiert() As Brush
-        Return New SolidBrush(Me.BrushModulTraegerNichtSelektiert)
+        Return New SolidBrush(Me.ColorModulTraegerNichtSelektiert)
     End Function
 #Region "Brushes für Schienen"
     Public Function getBrushRail(ByVal p_Selected As Boolean, p_enumArtDerSchiene As enumArtDerSchiene) As Brush
@@ -240,10 +240,10 @@ Partial Public Class UserRoofComplete
 
 #Region "Brushes für RoofPoints"
     Public Function getBrushRoofPointUnSelected() As Brush
-        Return New SolidBrush(Me.BrushRoofPointUnSelected)
+        Return New SolidBrush(Me.ColorRoofPointUnSelected)
     End Function
     Public Function getBrushRoofPointSelected() As Brush
-        Return New SolidBrush(Me.BrushRoofPointSelected)
+        Return New SolidBrush(Me.ColorRoofPointSelected)
     End Function
     Public Function getBrushRoofPoint(ByVal p_Selected As Boolean) As Brush
         If p_Selected Then

@@ -121,8 +121,8 @@ Partial Public Class UserRoofComplete
 
 		If CType(RoofElemente1, RoofElemente).AreRoofpointsClosed(Nothing) Then
 			CType(RoofElemente1, RoofElemente).DrawDachkonstruktion(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y, 0)
-		ElseIf RoofElemente1.m_Points IsNot Nothing AndAlso RoofElemente1.m_Points.GetLength(0) >= 2 Then
-			graph.DrawLines(Pens.Black, RoofElemente1.m_Points)
+		ElseIf RoofElemente1.Dacheckpunkte_cm IsNot Nothing AndAlso RoofElemente1.Dacheckpunkte_cm.GetLength(0) >= 2 Then
+			graph.DrawLines(Pens.Black, RoofElemente1.Dacheckpunkte_cm)
 		End If
 
 		If RoofElemente1.ShowModulRaster Then

@@ -104,7 +104,7 @@ Partial Public Class UserRoofComplete
             ' / scale2D. It is then shifted by the scroll position and OffsetX. AutoScrollPosition
             ' is zero or negative, so scrolling moves the origin left.
             Dim _RoofNull As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.X * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor))
-            _RoofNull = _RoofNull + Me.RoofFrame.AutoScrollPosition.X + Me.RoofElemente1.m_OffsetXTemp_cm
+            _RoofNull = _RoofNull + Me.RoofFrame.AutoScrollPosition.X + Me.RoofElemente1.OffsetXTemp_cm
             Dim _Rest As Integer = Math.Max(Me.Width - Me.RoofFrame.Width - 50, Me.RoofElemente1.Width)
             ' sr is the index of the last tick to the right that stays within _Rest. CInt rounds,
             ' so sr is lowered by one when rounding overshot. Example: 200 px of room at 35 px per
@@ -170,7 +170,7 @@ Partial Public Class UserRoofComplete
             'Y - Achse beschriften
             '------------------------------------------------------------------
             _Z = 0
-            Dim _RoofNull_Height As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.Y * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)) + Me.RoofElemente1.m_OffsetYTemp_cm
+            Dim _RoofNull_Height As Single = Me.RoofElemente1.RoofSize / 2 + (DirectCast(Me.RoofElemente1, RoofElemente).Origin_cm.Y * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)) + Me.RoofElemente1.OffsetYTemp_cm
             _RoofNull_Height += Me.RoofFrame.AutoScrollPosition.Y
 
             'Oben
@@ -287,10 +287,10 @@ Partial Public Class UserRoofComplete
                         winkel_Pult = -winkel_Pult - 90
                     End If
 
-                    _RoofNull = DirectCast(Me.RoofElemente1.getPoints(), PointF())(3).X
-                    _RoofNull_Height = DirectCast(Me.RoofElemente1.getPoints(), PointF())(3).Y
+                    _RoofNull = DirectCast(Me.RoofElemente1.Dacheckpunkte_cm, PointF())(3).X
+                    _RoofNull_Height = DirectCast(Me.RoofElemente1.Dacheckpunkte_cm, PointF())(3).Y
                     Dim delta_roofNull_to_SD As Single = _RoofNull_Height * Math.Sin(winkel / 180 * Math.PI)  'Winkel zum Eckpunkt rechts Unten
-                    Dim delta_SD_to_X As Single = DirectCast(Me.RoofElemente1.getPoints(), PointF())(0).Y - (Me.RoofElemente1.RoofSize / 2)
+                    Dim delta_SD_to_X As Single = DirectCast(Me.RoofElemente1.Dacheckpunkte_cm, PointF())(0).Y - (Me.RoofElemente1.RoofSize / 2)
 
                     _Z = 0
 

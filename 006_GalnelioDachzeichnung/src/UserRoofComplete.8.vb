@@ -43,7 +43,7 @@ Partial Public Class UserRoofComplete
 
         zaehler = 0
 
-        datenDachzeichnung = CType(Me.getDatenDachzeichnung(), Data.Dachzeichnung)
+        datenDachzeichnung = Me.DatenZeichnung
 
         'Vorgabe: Eckposition links unten
         xStart = (Me.RoofElemente1.eavesDistance / 2 + datenDachzeichnung.yEckenversatzInMM) * (Me.RoofElemente1.ScaleFactor / Me.ScaleFactor)
@@ -152,7 +152,7 @@ Partial Public Class UserRoofComplete
 
             Next
 
-            PunkteUmrechnen(ptCoord)
+            PunkteScale(ptCoord)
 
             Return ptCoord
 
@@ -167,7 +167,7 @@ Partial Public Class UserRoofComplete
 
     Public Function getDatenDachzeichnung(ByVal p_DatenDachzeichnung As Data.Dachzeichnung, ByVal p_DatenDZfuerUndoSpeichern As Boolean, ByVal p_datenAusUserroofCompleteUebernehmen As Boolean) As Data.Dachzeichnung
 
-        Return RoofElemente1.getDatenDachzeichnung(p_DatenDachzeichnung, p_DatenDZfuerUndoSpeichern, p_datenAusUserroofCompleteUebernehmen)
+        Return RoofElemente1.toDatenDachzeichnung(p_DatenDachzeichnung, p_DatenDZfuerUndoSpeichern, p_datenAusUserroofCompleteUebernehmen)
 
     End Function
 
@@ -208,7 +208,7 @@ Partial Public Class UserRoofComplete
         ' with only the new info and name.
         If p_DatenDachzeichnung.ListeDachEckpunkte Is Nothing OrElse p_DatenDachzeichnung.ListeDachEckpunkte.Count <= 0 Then Exit Sub
 
-        Me.RoofElemente1.HoleDatenAusDatenDachZeichnung(p_DatenDachzeichnung)
+        Me.RoofElemente1.RoofEinlesen(p_DatenDachzeichnung)
 
         ' Values are stored times 100, so 12.5 becomes 1250.
         Me.RoofElemente1.SkewedLengthTile = p_DatenDachzeichnung.vorversatzInMM * 100

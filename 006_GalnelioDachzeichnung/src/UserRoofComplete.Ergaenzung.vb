@@ -23,69 +23,41 @@ Partial Public Class UserRoofComplete
         Return Nothing
     End Function
 
-    Public Property BrushBorderPoint As Brush
 
-    Public Property BrushBorder As Brush
 
     Public Property BrushEinteilung As Brush
 
     Public Property BrushFlaeche As Brush
 
-    Public Property BrushGrundschieneNichtSelektiert As Brush
 
-    Public Property BrushGrundschieneSelektiert As Brush
 
-    Public Property BrushInvisiablePoint As Brush
 
-    Public Property BrushModulDuenn As Brush
 
-    Public Property BrushModulMikro As Brush
 
-    Public Property BrushModulMono As Brush
 
-    Public Property BrushModulPoly As Brush
 
-    Public Property BrushModulTraegerNichtSelektiert As Brush
 
-    Public Property BrushModulTraegerSelektiert As Brush
 
-    Public Property BrushOutOfRoof As Brush
 
-    Public Property BrushRafterSelected As Brush
 
-    Public Property BrushRafterUnSelected As Brush
 
-    Public Property BrushRoofPointSelected As Brush
 
-    Public Property BrushRoofPointUnSelected As Brush
 
-    Public Property BrushRoof As Brush
 
-    Public Property BrushSelectedBorder As Brush
 
-    Public Property BrushSelectedPoint As Brush
 
-    Public Property BrushUnSelectedBorder As Brush
 
-    Public Property BrushVerblechung As Brush
 
-    Public Property BrushZoneF As Brush
 
-    Public Property BrushZoneG As Brush
 
-    Public Property Brushbackimage As Brush
 
     Public Function CalculateBucketSize(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
     End Function
 
-    Public Property ColorInvert As Color
 
     Public Property ColorPen As Color
 
-    Public Function ColorSameBrush(ByVal p1 As Object) As Brush
-        Return Nothing
-    End Function
 
     Public Property ContextMenuStrip_ModuleDrawArea As Object
 
@@ -310,9 +282,7 @@ Partial Public Class UserRoofComplete
 
     Public Property getBrushEckbereich As Brush
 
-    Public Property getBrushQuerschieneSelected As Brush
 
-    Public Property getBrushQuerschieneUnselected As Brush
 
     Public Function getBrushRafterpunkt(ByVal p1 As Object, ByVal p2 As Object) As Brush
         Return Nothing
@@ -320,9 +290,7 @@ Partial Public Class UserRoofComplete
 
     Public Property getBrushRandbereich As Brush
 
-    Public Property getBrushSchieneSelected As Brush
 
-    Public Property getBrushSchieneUnselected As Brush
 
     Public Property getDachelemente As Object
 
@@ -434,5 +402,45 @@ Partial Public Class UserRoofComplete
             RaiseEvent LEDFieldSelected(Me, EventArgs.Empty)
         End Sub
     End Class
+
+
+    ''' <summary>Gegenfarbe zur Dachfarbe, damit Linien auf dem Dach sichtbar bleiben.</summary>
+    Public ReadOnly Property ColorInvert As Color
+        Get
+            Return Color.FromArgb(255 - Me.ColorRoof.R, 255 - Me.ColorRoof.G, 255 - Me.ColorRoof.B)
+        End Get
+    End Property
+
+    ''' <summary>True, wenn Umrandung und Dach dieselbe Farbe haben und die Umrandung nicht zu sehen waere.</summary>
+    Public Function ColorSameBrush(ByVal p_Dach As RoofElemente) As Boolean
+        Return Me.ColorBorder.ToArgb() = Me.ColorRoof.ToArgb()
+    End Function
+
+    ''' <summary>Farben der Verblechungen und Buegel.</summary>
+    Public Property BrushVerblechung As New VerblechungsFarben()
+
+    Public ReadOnly Property getBrushSchieneSelected As Brush
+        Get
+            Return New SolidBrush(Me.ColorGrundschieneSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushSchieneUnselected As Brush
+        Get
+            Return New SolidBrush(Me.ColorGrundschieneNichtSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushQuerschieneSelected As Brush
+        Get
+            Return New SolidBrush(Me.ColorModulTraegerSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushQuerschieneUnselected As Brush
+        Get
+            Return New SolidBrush(Me.ColorModulTraegerNichtSelektiert)
+        End Get
+    End Property
 
 End Class
