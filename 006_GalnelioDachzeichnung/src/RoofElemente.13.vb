@@ -48,7 +48,7 @@ Partial Public Class RoofElemente
             ' caller.
             Try
                 parentRoof.UpdateStatus()
-                UpdateModule()
+                UpdateModule(Me.ClientRectangle, Point.Empty)
                 UpdateZeichnung()
             Catch ex As Exception
 
@@ -88,11 +88,11 @@ Partial Public Class RoofElemente
 
         For Each pvModulticket As Data.PVModul In p_DatenDachzeichnung.ListePVModule
 
-            ' GetModulsize is in mm (it is also stored as sizeInMM). Dividing by 10 and
+            ' ModulSizeEffektiv_mm is in mm (it is also stored as sizeInMM). Dividing by 10 and
             ' multiplying by Zoomfaktor gives the pixel size, e.g. 1650 mm at zoom 0.5 → 82 px.
             pvModule = New Controls.PVModul(Me, _
-                                            New Size(CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Width / 10 * ScaleFactor), _
-                                                     CInt(parentRoof.GetModulsize(pvModulticket.IstHochkant).Height / 10 * ScaleFactor)), _
+                                            New Size(CInt(parentRoof.ModulSizeEffektiv_mm(pvModulticket.IstHochkant).Width / 10 * ScaleFactor), _
+                                                     CInt(parentRoof.ModulSizeEffektiv_mm(pvModulticket.IstHochkant).Height / 10 * ScaleFactor)), _
                                             New Controls.PVModul.delegateAddModulNachReferenzModul(AddressOf AddModulNachReferenzModul), _
                                             pvModulticket.IstHochkant, -1, -1, -1, Nothing, -1, m_ModulHoeheZ_m, 0, 0)
 
@@ -109,13 +109,13 @@ Partial Public Class RoofElemente
             ' mm with Y pointing down, and subtracts the module height so the stored point is the
             ' module's lower-left corner. Example: Origin_cm.Y=500, Position_m.Y=1.2, height 1000
             ' → (500-120)*10-1000 = 2800 mm. x_cm and y_cm hold mm despite their names.
-            y_cm = (Origin_cm.Y - pvModulticket.Position_m.Y * 100) * 10 - parentRoof.GetModulsize(pvModulticket.IstHochkant).Height   ' mm
+            y_cm = (Origin_cm.Y - pvModulticket.Position_m.Y * 100) * 10 - parentRoof.ModulSizeEffektiv_mm(pvModulticket.IstHochkant).Height   ' mm
 
             '--------------------------------------------------------------------------------------------------------
 
             pvModule.Location = New Point(CInt(x_cm / 10 * ScaleFactor + m_OffsetXTemp_cm + OffsetPixel / 2), CInt(y_cm / 10 * ScaleFactor + m_OffsetYTemp_cm + OffsetPixel / 2))
 
-            pvModule.sizeInMM = parentRoof.GetModulsize(pvModulticket.IstHochkant)
+            pvModule.sizeInMM = parentRoof.ModulSizeEffektiv_mm(pvModulticket.IstHochkant)
 
             pvModule.ModulAussparungLinksRechts_cm = pvModulticket.ModulAussparungLinksRechts_cm
 

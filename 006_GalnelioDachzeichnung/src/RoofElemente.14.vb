@@ -155,7 +155,7 @@ Partial Public Class RoofElemente
 
         ' If the roof type still has no construction of its own kind, it is generated. At most one
         ' branch runs.
-        If getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
+        If p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
             SetDachkonstruktion(True)
         ElseIf getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
             SetDachkonstruktion(True)

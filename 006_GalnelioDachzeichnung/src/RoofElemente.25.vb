@@ -96,7 +96,7 @@ Partial Public Class RoofElemente
 
                             listWegpunkte = New List(Of PointF)
                             listWegpunkte.Add(WorldpointA)
-                            AddKabel(New Kabel(RoofIndex,
+                            AddKabel(New Kabel(Me.getNextIDKabel(),
                                                listWegpunkte,
                                                Me,
                                                CDec(Width / 2.0F + m_OffsetXTemp_cm),

@@ -247,7 +247,7 @@ End Sub
 		Try
 			Me.clearDachobject()
 			Me.clearVerschattung()
-			Me.clearRoofpoints()
+			ClearRoofPoints(Me)
 			Me.clearLists()
 		Catch ex As Exception
 		End Try

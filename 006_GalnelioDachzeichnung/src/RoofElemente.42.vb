@@ -17,7 +17,7 @@ Partial Public Class RoofElemente
         Dim noneSelected As Boolean
         For j = 0 To m_ListeStoerObjekte.Count - 1
             If m_ListeStoerObjekte(j).IsSelected Then
-                SetDisturbObjectSelected(m_ListeStoerObjekte(j), False)
+                SetDisturbObjectSelected(m_ListeStoerObjekte(j).ID, False)
                 RaiseEvent eventSelectedStoerobjectChanged(Me, EventArgs.Empty, ListeStoerObjekte(j), False)
                 noneSelected = True
             End If

@@ -142,7 +142,7 @@ Partial Public Class RoofElemente
 
                     ' Only battens inside the band between BereichOben_mm and BereichUnten_mm are
                     ' kept.
-                    If x_Latte(True) / 10 >= Me.BereichOben_mm AndAlso _
+                    If x_Latte.top_cm(True) / 10 >= Me.BereichOben_mm AndAlso _
                        x_Latte.Bottom_cm(True) / 10 <= Me.BereichUnten_mm Then
                         m_ListeDachkonstruktion.Add(x_Latte)
                     End If

@@ -72,7 +72,7 @@ Partial Public Class RoofElemente
                 ' and vertically.
                 For Each rP As Controls.RafterPoint In RafterPoints
                     If refDk.left_mm <= rP.positionInCM.X And refDk.right_mm >= rP.positionInCM.X Then
-                        If refDk.Bottom_cm(False) <= rP.positionInCM.Y AndAlso refDk(False) >= rP.positionInCM.Y Then
+                        If refDk.Bottom_cm(False) <= rP.positionInCM.Y AndAlso refDk.top_cm(False) >= rP.positionInCM.Y Then
                             Return True
                         End If
                     End If
@@ -81,7 +81,7 @@ Partial Public Class RoofElemente
                 ' Here the module has to lie fully within the construction's left and right
                 ' bounds. The rafter point only has to lie within its vertical range.
                 For Each rP As Controls.RafterPoint In RafterPoints
-                    If refDk.Bottom_cm(False) <= rP.positionInCM.Y AndAlso refDk(False) >= rP.positionInCM.Y Then
+                    If refDk.Bottom_cm(False) <= rP.positionInCM.Y AndAlso refDk.top_cm(False) >= rP.positionInCM.Y Then
                         If refDk.left_mm <= p_refPvm.Left AndAlso refDk.right_mm >= p_refPvm.Right Then
                             'Berührungspunkte in Project sind für Untersicht Pfetten erzeugt worden mit X-Value = Position der Dachkonstruktion, daher Abfrage auf die ganze Höhe, nicht bestimmten X-Wert()
                             Return True

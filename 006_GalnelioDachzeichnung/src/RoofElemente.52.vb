@@ -139,7 +139,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                     End If
 
                     refModuleAreaInMMx10 = p_refModul.RectAreaInMMx10
-                    extensionUp_cm = Math.Abs(refModuleAreaInMMx10.Top - refDKOben(True) * 10)
+                    extensionUp_cm = Math.Abs(refModuleAreaInMMx10.Top - refDKOben.top_cm(True) * 10)
 
                     ' The origin moves up by the extension and the height grows by the same
                     ' amount, so the bottom edge stays where it was.
@@ -160,7 +160,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                     refModuleAreaInMMx10 = p_refModul.RectAreaInMMx10
                     ' As with RECHTS, 10 is added before scaling. Example: Bottom 2500,
                     ' refDKUnten(True) 230 gives |2500 - 2400| = 100.
-                    extensionDown_cm = Math.Abs(refModuleAreaInMMx10.Bottom - (refDKUnten(True) + 10) * 10)
+                    extensionDown_cm = Math.Abs(refModuleAreaInMMx10.Bottom - (refDKUnten.top_cm(True) + 10) * 10)
 
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New SizeF(CSng(p_refModul.sizeInMM.Width), CSng(p_refModul.sizeInMM.Height + extensionDown_cm)))
                 Else

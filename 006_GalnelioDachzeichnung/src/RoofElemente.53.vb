@@ -339,7 +339,7 @@ Partial Public Class RoofElemente
     Public Shared Function getPVModulLautRichtungVonReferenzModul(ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_refPVM As Controls.PVModul, ByVal p_ListePVModule As List(Of Controls.PVModul)) As Controls.PVModul
 
         ' inkorrekte Aufrufe abfangen
-        If p_Richtung Is Nothing Then Return Nothing
+        If p_Richtung = Galnelio.Typ.Richtung.UNBEKANNT Then Return Nothing
         If p_refPVM Is Nothing Then Return Nothing
 
         Select Case p_Richtung

@@ -181,8 +181,8 @@ Partial Public Class RoofElemente
         Dim returnValue As Region
 
         'Abwandeln auf die Pos des Daches.
-        Dim scrollWert_left As Point = Me.parentRoof.RoofFrame.AutosSroll
-        Dim scrollWert_Roof As Point = Me.parentRoof.AutosSroll
+        Dim scrollWert_left As Point = Me.parentRoof.RoofFrame.AutoScrollPosition
+        Dim scrollWert_Roof As Point = Me.parentRoof.AutoScrollPosition
         ' X comes from the viewport's scroll and Y from the parent roof's scroll. Both are
         ' negated, so the rectangle covers the part of this panel that is currently visible.
         Dim posViewPort As Point = New Point(-scrollWert_left.X, -scrollWert_Roof.Y)
@@ -200,7 +200,7 @@ Partial Public Class RoofElemente
 
         ' Shifts the clipped result by the viewport scroll so it lines up with the scrolled
         ' view.
-        returnValue.Translate(Me.parentRoof.RoofFrame.AutosSroll.X, Me.parentRoof.RoofFrame.AutosSroll.Y)
+        returnValue.Translate(Me.parentRoof.RoofFrame.AutoScrollPosition.X, Me.parentRoof.RoofFrame.AutoScrollPosition.Y)
 
         Return returnValue
     End Function

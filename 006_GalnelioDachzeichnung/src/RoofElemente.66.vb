@@ -18,7 +18,7 @@ Partial Public Class RoofElemente
         'Überprüfung ob Modulfelder zu nahe beieinander
         For Each QF1 In ListeModulFelder
             ' Raised once per outer field, so each field can get its own minimum distance.
-            RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, QF1, abstand, 0)
+            RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, QF1.IstHochformat, abstand, 0)
 
             For Each QF2 In ListeModulFelder
                 If QF1.ID <> QF2.ID Then

@@ -85,7 +85,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
         Dim offsetSpalteIndex_Hersteller As Decimal
 
         ' A missing start position counts as top left.
-        If p_position Is Nothing Then
+        If p_position = StartPosition.UNBEKANNT Then
             p_position = StartPosition.LINKSOBEN
         End If
 
@@ -156,7 +156,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
         Dim offsetReiheIndex_andres_Schlepp As Decimal
         Dim offsetReiheIndex_Hersteller As Decimal
 
-        If p_position Is Nothing Then
+        If p_position = StartPosition.UNBEKANNT Then
             p_position = StartPosition.LINKSOBEN
         End If
 
@@ -222,7 +222,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
         Dim GapX_mm As Decimal = Me.ScaleFactor
         Dim GapY_mm As Decimal = Me.ScaleFactor
-        Dim groesseNormalHochkant_cm As Size = parentRoof.getModulGroesse(p_IstHochkant)
+        Dim groesseNormalHochkant_cm As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
         Dim abstand_als_Rueckgabewert As Size
 
         'Event wird ausgelösst und außerhalb des Steuerelementes kann der Wert ermittelt werden

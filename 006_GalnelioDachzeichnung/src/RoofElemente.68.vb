@@ -31,7 +31,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Sub AddModulVoll(Optional p_IstHochkant As Boolean = True, Optional p_Position As Typ.StartPosition = Nothing, Optional ByVal p_Modulabstand_mm As Single = -1)
         ' Without a position, filling starts at the top left.
-        If p_Position IsNot Nothing Then
+        If p_Position <> Typ.StartPosition.UNBEKANNT Then
             ' Integer.MaxValue as count leaves the roof, not a number, as the limit.
             AddModul(p_IstHochkant, True, Integer.MaxValue, p_Position, 20, p_Modulabstand_mm, True, False)
         Else
@@ -56,7 +56,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Sub AddModulNachAnzahl(ByVal p_IstHochkant As Boolean, ByVal p_AnzModul As Integer, _
         Optional ByVal p_Position As Typ.StartPosition = Nothing, Optional ByVal p_ModulVertikalAbstand_mm As Single = -1)
-        If p_Position IsNot Nothing Then
+        If p_Position <> Typ.StartPosition.UNBEKANNT Then
             AddModul(p_IstHochkant, False, p_AnzModul, p_Position, p_ModulVertikalAbstand_mm, -1, True, False)
         Else
             AddModul(p_IstHochkant, False, p_AnzModul, Typ.StartPosition.LINKSOBEN, p_ModulVertikalAbstand_mm, -1, True, False)
@@ -218,14 +218,14 @@ Partial Public Class RoofElemente
         If m_ScaleFactor > 1 Then
             m_ScaleFactor = 1
             m_zoomCounts = 0
-            ScaleFactor(1)
+            SetScale(1)
         End If
 
         If Not l_Platziert Then
             ' With no handler the gap stays 0 by 0 and modules are placed edge to edge.
             RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, p_IstHochkant, l_AbstandPVModuleXY, p_ModulVertikalAbstand_mm)
 
-            l_ModulGroesseXY_MM = parentRoof.GetModulGroesse_mm(p_IstHochkant)
+            l_ModulGroesseXY_MM = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
             l_StartX_MM = CInt(p_LinkeUntereGeneratoreckeVonObenLinksX_cm * 10)
             ' The given point is the lower-left corner measured from the top left, so the
             ' module height is subtracted to get the top edge. For example, 500 cm and a 1700

@@ -96,7 +96,7 @@ Partial Public Class RoofElemente
             Return
         End If
 
-        If p_Position Is Nothing Then
+        If p_Position = StartPosition.UNBEKANNT Then
             p_Position = StartPosition.LINKSOBEN
         End If
 
@@ -177,13 +177,13 @@ Partial Public Class RoofElemente
             ' Abstand zwischen den Modulen berechnen
             RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, p_IstHochkant, modulAbstand, p_ModulVertikalAbstand_mm)
 
-            modulGroesse = parentRoof.PVModulSize(p_IstHochkant)
+            modulGroesse = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
             bereichX = 0
             bereichY = 0
             bereichBreite = 0
             bereichHoehe = 0
             ' The column width is taken before the landscape swap below, so it always uses the
-            ' size as returned by PVModulSize.
+            ' size as returned by ModulSizeEffektiv_mm.
             spaltenBreite = CDec(modulGroesse.Width + modulAbstand.Width)
 
             ' The centred case reads Height for the X step when in landscape. Together with this
@@ -347,7 +347,7 @@ Partial Public Class RoofElemente
 
             ' This checks against the unswapped module size. If not even one module fits, nothing
             ' is placed and the area is cleared.
-            If parentRoof.PVModulSize(p_IstHochkant).Height > bereichHoehe OrElse parentRoof.PVModulSize(p_IstHochkant).Width > bereichBreite Then
+            If parentRoof.ModulSizeEffektiv_mm(p_IstHochkant).Height > bereichHoehe OrElse parentRoof.ModulSizeEffektiv_mm(p_IstHochkant).Width > bereichBreite Then
                 ' Es passt kein Modul in den Bereich
                 Me.Platzierungsbereich = RectangleF.Empty
             Else

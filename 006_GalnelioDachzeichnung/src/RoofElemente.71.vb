@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
 		Me.VerblechungOffsetOben = CSng(Me.VerblechungOffsetOben + offsetOben / 10)
 		Me.VerblechungOffsetUnten = CSng(Me.VerblechungOffsetUnten + offsetUnten / 10)
 
-		If p_Position Is Nothing Then
+		If p_Position = Typ.StartPosition.UNBEKANNT Then
 			p_Position = StartPosition.LINKSOBEN
 		End If
 
@@ -124,7 +124,7 @@ Partial Public Class RoofElemente
 
 			RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, p_IstHochkant, abstand, p_ModulVertikalAbstand_mm)
 
-			modulGroesse = parentRoof.ModulGroesse(p_IstHochkant)
+			modulGroesse = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
 
 			'Startpunkt und Richtung der Spalten und Reihen
 			Select Case p_Position

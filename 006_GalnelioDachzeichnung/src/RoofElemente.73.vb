@@ -237,7 +237,7 @@ Partial Public Class RoofElemente
                     End If
 
                     gesammtesModulAnbauen = 0
-                    gesammtesModulAnbauen = Me.AddModul(aktuellerPVModul, anzahlAbzubauendeModule, p_richtung)
+                    gesammtesModulAnbauen = Me.AddModulNachReferenzModul(aktuellerPVModul, anzahlAbzubauendeModule, p_richtung)
 
                     anzahlAngefragteModule = anzahlAngefragteModule + anzahlAbzubauendeModule
                     moduleNumber = moduleNumber + gesammtesModulAnbauen

@@ -159,8 +159,8 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Function sindAnschlussdoseVomGleichenStrang(ByVal p_AnschlussDoseModul1 As AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As AnschlussDosePVModul) As Boolean
 
-        Dim pvm1 As PVModul = Me.getPVModulMitID(p_AnschlussDoseModul1.PVModulID)
-        Dim pvm2 As PVModul = Me.getPVModulMitID(p_AnschlussDoseModul2.PVModulID)
+        Dim pvm1 As PVModul = Me.getPVModulAusListe(p_AnschlussDoseModul1.PVModulID)
+        Dim pvm2 As PVModul = Me.getPVModulAusListe(p_AnschlussDoseModul2.PVModulID)
 
         If pvm2.reihenFolge = pvm1.reihenFolge Then
             If pvm2.PVModulIdentifikation.UNTID = pvm1.PVModulIdentifikation.UNTID Then
@@ -185,7 +185,7 @@ Partial Public Class RoofElemente
 
         ' Both branches differ only in the flag, which is True when the box under the mouse is
         ' already an active start point.
-        If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseMitID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
+        If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseUeberID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
             initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
             initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(m_AnschlussDoseUnterMaus, False, enumAnlegeArtDesKabels.Benutzerdefiniert)
@@ -198,7 +198,7 @@ Partial Public Class RoofElemente
 
         ' The flag again reports whether the box is already an active start point, not an end
         ' point.
-        If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseMitID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
+        If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseUeberID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
             initialisiereAnschlussDoseAlsEndPunktEinesStranges(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
 

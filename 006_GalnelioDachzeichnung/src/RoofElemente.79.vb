@@ -146,8 +146,8 @@ Partial Public Class RoofElemente
     ''' </summary>
     Private Sub kabelAuslegungManuelVariante(p_AnschlussDoseModul1 As AnschlussDosePVModul, p_AnschlussDoseModul2 As AnschlussDosePVModul)
 
-        Dim pvModul1 As PVModul = getModulAnhandID(p_AnschlussDoseModul1.ModulID)
-        Dim pvModul2 As PVModul = getModulAnhandID(p_AnschlussDoseModul2.ModulID)
+        Dim pvModul1 As PVModul = getPVModulAusListe(p_AnschlussDoseModul1.ModulID)
+        Dim pvModul2 As PVModul = getPVModulAusListe(p_AnschlussDoseModul2.ModulID)
 
         ' nur Module desselben Wechselrichters und Strangs verbinden
         If pvModul1.WRnummer <> pvModul2.WRnummer OrElse pvModul1.StrangNummer <> pvModul2.StrangNummer Then
@@ -168,7 +168,7 @@ Partial Public Class RoofElemente
 
         ' The pre-edit state is raised only after all checks pass, so a refused connection
         ' saves no state.
-        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelManuellZeichnen, Me.listeKabel, Me.listeAnschlussDosenPVModul, getSelectedKabel)
+        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelManuellZeichnen, Me.listeKabel, Me.listeAnschlussDosenPVModul, DirectCast(getSelectedRaceway(), Controls.Kabel))
 
         ' The first module's orientation decides the cable style for both.
         If Me.istModulHochkant(pvModul1) Then

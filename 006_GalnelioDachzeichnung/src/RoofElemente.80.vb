@@ -116,7 +116,7 @@ Partial Public Class RoofElemente
 				If p_AnschlussDoseModul1.HatKabel Then
 					' A box that already has a cable keeps its shape: a Linie cable gets
 					' another line, and any other form gets an arc.
-					If Me.GetKabel(p_AnschlussDoseModul1.Tag).FormDesKabels = enumFormDesKabels.Linie Then
+					If Me.getKabelUeberID(p_AnschlussDoseModul1.Tag).FormDesKabels = enumFormDesKabels.Linie Then
 						Me.VerbindungMitAbstandErzeugenLinie(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, Me.istModulAnschlussGleicherStrang(p_AnschlussDoseModul1, p_AnschlussDoseModul2), _modulSpaltAbstand, _kabelAnlegeArt)
 					Else
 						Me.VerbindungMitAbstandErzeugenBogen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, Me.istModulAnschlussGleicherStrang(p_AnschlussDoseModul1, p_AnschlussDoseModul2), _modulSpaltAbstand, _kabelAnlegeArt)
@@ -162,7 +162,7 @@ Partial Public Class RoofElemente
 
 		If _modulItem IsNot Nothing Then
 			''Anfang mit dem Modul mit der kleinsten Fortlaufenden Nummer
-			Me.AnfangsverbindungErzeugen(Me.GetAnschlussDose(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
+			Me.AnfangsverbindungErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
 		End If
 
 		''Anschlüsse der aufeinanderfolgenden Module verbinden
@@ -174,8 +174,8 @@ Partial Public Class RoofElemente
 		Do Until i > iEnde
 			' DirectCast throws if a box is of another type. Nothing passes through, and the
 			' pair is then skipped by the check at the top of the single-pair routine.
-			_AnschlussDose1 = DirectCast(Me.GetAnschlussDose(_PVModuleListeOriginal(i).AnschlussDoseID), AnschlussDosePVModul)
-			_AnschlussDose2 = DirectCast(Me.GetAnschlussDose(_PVModuleListeOriginal(i + 1).AnschlussDoseID), AnschlussDosePVModul)
+			_AnschlussDose1 = DirectCast(Me.getAnschlussDoseUeberID(_PVModuleListeOriginal(i).AnschlussDoseID), AnschlussDosePVModul)
+			_AnschlussDose2 = DirectCast(Me.getAnschlussDoseUeberID(_PVModuleListeOriginal(i + 1).AnschlussDoseID), AnschlussDosePVModul)
 
 			Me.kabelAuslegungsVarianteEinzelModuelHochkant(_AnschlussDose1, _AnschlussDose2, _PVModuleListeOriginal(i), _PVModuleListeOriginal(i + 1), enumAnlegeArtDesKabels.Automatisch)
 
@@ -186,7 +186,7 @@ Partial Public Class RoofElemente
 
 		If _modulItem IsNot Nothing Then
 			''Ende mit dem Modul mit der größten Fortlaufenden Nummer
-			Me.EndverbindungErzeugen(Me.GetAnschlussDose(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
+			Me.EndverbindungErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
 		End If
 
 		' The display is refreshed once, after all cables exist.

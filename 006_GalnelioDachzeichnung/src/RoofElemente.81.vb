@@ -81,19 +81,19 @@ Partial Public Class RoofElemente
         ' 2's kabelLeer_p cable is checked instead.
         If p_AnschlussDoseModul1.istKabelVollVorhanden Then
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonUntenNachObenRechts Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonUntenNachObenRechts Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.Linie Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.Linie Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.KabelAnfang Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.KabelAnfang Then
 
                 ' Kabel fängt an
 
@@ -102,7 +102,7 @@ Partial Public Class RoofElemente
 
             ' Downward only when box 1 lies strictly right of box 2. Example: X 120 against 100
             ' gives True, while equal X gives False.
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenRechts Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenRechts Then
 
                 locAnschlussDoseModul1unten = p_AnschlussDoseModul1.Location
 
@@ -113,14 +113,14 @@ Partial Public Class RoofElemente
                 End If
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenLinks Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenLinks Then
                 Return False
             End If
 
             ' Downward when box 1 lies right of box 2. If they are in different columns, not
             ' downward. In the same column, downward only when box 1 has the larger Y, which is
             ' lower on screen. Example: equal X with Y 200 against 150 gives True.
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonUntenNachObenLinks Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.SeitenAbschlussVonUntenNachObenLinks Then
 
                 locAnschlussDoseModul2unten = p_AnschlussDoseModul1.Location
 
@@ -145,7 +145,7 @@ Partial Public Class RoofElemente
             End If
 
             ' Any shape not tested above, other than Sonderform, counts as not downward.
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.Sonderform Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.Sonderform Then
                 Return False
             End If
 
@@ -218,19 +218,19 @@ Partial Public Class RoofElemente
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenLinks Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenLinks Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.Linie Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.Linie Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.KabelAnfang Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.KabelAnfang Then
                 Return False
             End If
 
@@ -249,21 +249,21 @@ Partial Public Class RoofElemente
 
         If p_AnschlussDoseModul1.istKabelVollVorhanden Then
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenRechts Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenRechts Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenObenNachUntenRechts Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenObenNachUntenRechts Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenNachOben Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.BogenNachOben Then
                 Return True
             End If
 
             ' For Linie the centre points are compared, not Location. It bends right only when the
             ' next box lies strictly left. Example: centre X 300 against 250 gives True.
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.Linie Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels = enumFormDesKabels.Linie Then
 
                 locAnschlussDosePunkt1rechts = p_AnschlussDoseModul1.Mittelpunkt
 
@@ -277,7 +277,7 @@ Partial Public Class RoofElemente
 
             ' Sonderform always counts as a right bend. Any shape not tested above counts as not
             ' right.
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.Sonderform Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.Sonderform Then
                 Return False
             End If
 
@@ -289,19 +289,19 @@ Partial Public Class RoofElemente
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenNachUnten Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenLinks Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.BogenUntenNachObenLinks Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.Linie Then
+            If getKabelUeberID(p_AnschlussDoseModul2.kabelLeer_p).FormDesKabels = enumFormDesKabels.Linie Then
                 Return True
             End If
 
-            If getKabel(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.KabelAnfang Then
+            If getKabelUeberID(p_AnschlussDoseModul1.kabelVoll_p).FormDesKabels <> enumFormDesKabels.KabelAnfang Then
                 Return False
             End If
 

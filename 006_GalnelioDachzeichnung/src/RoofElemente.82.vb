@@ -128,7 +128,7 @@ Partial Public Class RoofElemente
 
             ' Appending to listeKabel makes this route's heights visible to the overlap check
             ' of later calls.
-            kabel1 = New Kabel(Me.Parent, listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+            kabel1 = New Kabel(Me.getNextIDKabel(), listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
             listeKabel.Add(kabel1)
             ' Both boxes reference the same Spannungstraeger, so box 1's outgoing and box 2's
             ' incoming cable stay one object.
@@ -200,7 +200,7 @@ Partial Public Class RoofElemente
 
             listePoints.Add(p_AnschlussDoseModul2.AnschlussPunkt)
 
-            kabel2 = New Kabel(Me.Parent, listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+            kabel2 = New Kabel(Me.getNextIDKabel(), listePoints, Me, CDec(EmpiricalWidth / 2 + m_OffsetXTemp_cm), CDec(EmpiricalWidth / 2 + m_OffsetYTemp_cm), CDec(m_ScaleFactor / parentRoof.ScaleFactor), p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
             listeKabel.Add(kabel2)
             p_AnschlussDoseModul1.KabelAbgehend = kabel2.Spannungstraeger
             p_AnschlussDoseModul2.KabelAnkommend = kabel2.Spannungstraeger

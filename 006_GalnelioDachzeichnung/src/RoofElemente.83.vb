@@ -51,7 +51,7 @@ Partial Public Class RoofElemente
 
 				' parentRoof must be set before this call, because its ScaleFactor is read for the
 				' ratio passed to Kabel.
-				kabelRechts = New Kabel(Me.ScaleFactor, pointsKabelRechts, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+				kabelRechts = New Kabel(Me.getNextIDKabel(), pointsKabelRechts, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
 				Me.listeKabel.Add(kabelRechts)
 
 				p_AnschlussDoseModul1.setKabelID(kabelRechts.ID)
@@ -66,7 +66,7 @@ Partial Public Class RoofElemente
 			pointsKabelLinks.Add(New PointF(X:=p_AnschlussDoseModul2.PunktPlusPol.X - Me.KabelAbstand_cm, Y:=p_AnschlussDoseModul2.PunktPlusPol.Y))
 			pointsKabelLinks.Add(p_AnschlussDoseModul2.PunktPlusPol)
 
-			kabelLinks = New Kabel(Me.ScaleFactor, pointsKabelLinks, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
+			kabelLinks = New Kabel(Me.getNextIDKabel(), pointsKabelLinks, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.Sonderform)
 			Me.listeKabel.Add(kabelLinks)
 
 			p_AnschlussDoseModul1.setKabelID(kabelLinks.ID)
@@ -108,7 +108,7 @@ Partial Public Class RoofElemente
 			formDesKabels = enumFormDesKabels.SeitenAbschlussVonUntenNachObenRechts
 		End If
 
-		kabel = New Kabel(Me.ScaleFactor, pointsKabel, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, formDesKabels)
+		kabel = New Kabel(Me.getNextIDKabel(), pointsKabel, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, formDesKabels)
 
 		Me.listeKabel.Add(kabel)
 
@@ -160,7 +160,7 @@ Partial Public Class RoofElemente
 			formDesKabels = enumFormDesKabels.SeitenAbschlussVonObenNachUntenLinks
 		End If
 
-		kabel = New Kabel(Me.ScaleFactor, pointsKabel, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, formDesKabels)
+		kabel = New Kabel(Me.getNextIDKabel(), pointsKabel, Me, Me.BreiteDerPanele / 2.0F + Me.SEDM_Abstand_vom_Rand, Me.BreiteDerPanele / 2 + Me.SEDM_Abstand_vom_unteren_Rand, m_ScaleFactor / Me.parentRoof.ScaleFactor, p_AnlegeArtDesKabels, formDesKabels)
 
 		Me.listeKabel.Add(kabel)
 

@@ -31,8 +31,8 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me, New Decimal(Me.Width / 2.0F + Me.Left),
-                                          New Decimal(Me.Width / 2.0F + Me.Top), New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me, New Decimal(Me.Width / 2.0F + Me.Left),
+                                          New Decimal(Me.Width / 2.0F + Me.Top), New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.Linie)
 
         'Kabel in die Kabelliste aufnehmen
@@ -79,10 +79,10 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
-                                          New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+                                          New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.BogenNachOben)
 
         'Kabel in die Kabelliste aufnehmen
@@ -123,10 +123,10 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
-                                          New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+                                          New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.BogenNachUnten)
 
         'Kabel in die Kabelliste aufnehmen
@@ -175,10 +175,10 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
-                                          New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+                                          New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.BogenUntenNachObenRechts)
 
         'Kabel in die Kabelliste aufnehmen
@@ -220,10 +220,10 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Kabel = New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
+        Kabel = New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me,
                                    New Decimal(Me.Width / 2.0F + Me.Left),
                                    New Decimal(Me.Width / 2.0F + Me.Top),
-                                   New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+                                   New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                    p_AnlegeArtDesKabels, enumFormDesKabels.BogenUntenNachObenLinks)
 
         'Kabel in die Kabelliste aufnehmen
@@ -256,10 +256,10 @@ Partial Public Class RoofElemente
         listePoint_PVModulVerbindung.Add(p_AnschlussDoseModul2.Loetpunkt_Plus1)
 
         'Kabel anlegen
-        Dim myKabel As New Controls.Kabel(Me.Parent, listePoint_PVModulVerbindung, Me,
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), listePoint_PVModulVerbindung, Me,
                                           New Decimal(Me.Width / 2.0F + Me.Left),
                                           New Decimal(Me.Width / 2.0F + Me.Top),
-                                          New Decimal(m_ScaleFactor / parentRoof.m_ScaleFactor),
+                                          New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
                                           p_AnlegeArtDesKabels, enumFormDesKabels.Linie)
 
         'Kabel in die Kabelliste aufnehmen

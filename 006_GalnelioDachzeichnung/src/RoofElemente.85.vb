@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
 
         ' The offset is half the cable width plus the drawing origin. The scale is this
         ' panel's factor divided by parentRoof.relationToInner.
-        neuesKabel = New Kabel(Parent,
+        neuesKabel = New Kabel(Me.getNextIDKabel(),
                                PointsPlusPol,
                                Me,
                                CDec(KabelBreite / 2.0F + NullpunktX),
@@ -195,7 +195,7 @@ Partial Public Class RoofElemente
 
         End If
 
-        neuesKabel = New Kabel(Parent,
+        neuesKabel = New Kabel(Me.getNextIDKabel(),
                                PointsPlusPol,
                                Me,
                                CDec(KabelBreite / 2.0F + NullpunktX),

@@ -70,7 +70,7 @@ Partial Public Class RoofElemente
 
         ' The scale passed to the cable is this panel's factor relative to the roof's display
         ' factor.
-        neuesKabel = New Controls.Kabel(Me.Parent, neueKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, form)
+        neuesKabel = New Controls.Kabel(Me.getNextIDKabel(), neueKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, form)
         Me.listeKabel.Add(neuesKabel)
         ' The cable name is stored on exactly the two poles it joins.
         p_AnschlussDoseModul1.KabelPlusPol = neuesKabel.Name
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
             ' and does not follow m_Kabelabstand.
             anfangsKabelListe.Add(New PointF(anfangsPunkt.X, CSng(anfangsPunkt.Y - 2.5)))
             anfangsKabelListe.Add(New PointF(anfangsPunkt.X, CSng(anfangsPunkt.Y + 2.5)))
-            anfangsKabel = New Controls.Kabel(Me.Parent, anfangsKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelAnfang)
+            anfangsKabel = New Controls.Kabel(Me.getNextIDKabel(), anfangsKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelAnfang)
             listeKabel.Add(anfangsKabel)
             p_AnschlussDose.KabelMinusPol = anfangsKabel.Name
         ElseIf Not p_AnschlussDose.PlusPolBelegt Then
@@ -107,7 +107,7 @@ Partial Public Class RoofElemente
             endKabelListe.Add(endPunkt)
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y - 2.5)))
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y + 2.5)))
-            endKabel = New Controls.Kabel(Me.Parent, endKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelEnde)
+            endKabel = New Controls.Kabel(Me.getNextIDKabel(), endKabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, enumAnlegeArtDesKabels.Automatisch, enumFormDesKabels.KabelEnde)
             listeKabel.Add(endKabel)
             p_AnschlussDose.KabelPlusPol = endKabel.Name
         End If
@@ -141,7 +141,7 @@ Partial Public Class RoofElemente
             kabelListe.Add(New PointF(kabelPunkt.X + CSng(Me.KabelAbstand_cm / 2), kabelPunkt.Y))
         End If
 
-        anfangsKabel = New Controls.Kabel(Me.Parent, kabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelAnfang)
+        anfangsKabel = New Controls.Kabel(Me.getNextIDKabel(), kabelListe, Me, Me.m_moduleAbstand / 2.0F + Me.m_Anschlusskabelueberhang, Me.m_moduleAbstand / 2.0F + Me.m_AnschlusskabelueberhangEnde, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelAnfang)
         listeKabel.Add(anfangsKabel)
         ' Only the minus pole is marked as holding this cable.
         p_AnschlussDose.KabelMinusPol = anfangsKabel.Name

@@ -53,7 +53,7 @@ Partial Public Class RoofElemente
 
         ' The offsets and scale are screen-to-plan terms, so parentRoof must be set before a cable
         ' end is laid.
-        Dim m_Kabel As New Kabel(Me.pnlMainFromRoofElements, m_StützpunkteDesKabels, Me, AnzeigeRand / 2 + Me.Left, AnzeigeRand / 2 + Me.Top, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelEnde)
+        Dim m_Kabel As New Kabel(Me.getNextIDKabel(), m_StützpunkteDesKabels, Me, AnzeigeRand / 2 + Me.Left, AnzeigeRand / 2 + Me.Top, m_ScaleFactor / parentRoof.ScaleFactor, p_AnlegeArtDesKabels, enumFormDesKabels.KabelEnde)
 
         listeKabel.Add(m_Kabel)
 

@@ -118,7 +118,7 @@ Partial Public Class RoofElemente
                     naechstesModul = getModulMitGroesstemXWertAusListe(ymodulcopy)
                 End If
 
-                zielModul = CType(Me.getPVModulByID(naechstesModul.ModulID), PVModul)
+                zielModul = CType(Me.getPVModulAusListe(naechstesModul.ModulID), PVModul)
                 ' A module whose ID is not found gets no number, and the counter does not
                 ' advance. The string positions therefore stay without gaps.
                 If zielModul IsNot Nothing Then

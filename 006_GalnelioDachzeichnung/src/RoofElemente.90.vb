@@ -227,7 +227,7 @@ Partial Public Class RoofElemente
 
                 ' The same offset and scale arguments are passed in every waypoint call below;
                 ' keep them in step.
-                getSelectedRaceway = New Controls.Kabel(Me.Parent, l_listeWaypoints, Me, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor), enumAnlegeArtDesKabels.Benutzerdefiniert, enumFormDesKabels.Sonderform)
+                getSelectedRaceway = New Controls.Kabel(Me.getNextIDKabel(), l_listeWaypoints, Me, (pvModulGroesseSkaliertIn_cm / 2 + m_OffsetXTemp_cm), (pvModulGroesseSkaliertIn_cm / 2 + pvModulGroesseSkaliertIn_cmHoehe), (m_ScaleFactor / parentRoof.ScaleFactor), enumAnlegeArtDesKabels.Benutzerdefiniert, enumFormDesKabels.Sonderform)
 
                 ' Links the box to the unsaved cable so that a cancel can find it again by
                 ' cable number.

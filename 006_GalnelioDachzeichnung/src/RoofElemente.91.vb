@@ -29,9 +29,9 @@ Partial Public Class RoofElemente
 
         If kabelAnschlussDoseMap Is Nothing Then
             kabelLinkeAnschlussDose = True
-        ElseIf GetPVModul(kabelAnschlussDoseMap.ID).PositionY <> GetPVModul(m_AnschlussDoseUnterMaus.ID).PositionY Then
+        ElseIf getModulUeberIDAnschlossDose(kabelAnschlussDoseMap.IDAnschlussDose).PositionY <> getModulUeberIDAnschlossDose(m_AnschlussDoseUnterMaus.IDAnschlussDose).PositionY Then
             kabelLinkeAnschlussDose = True
-        ElseIf GetPVModul(kabelAnschlussDoseMap.ID).PositionX <> GetPVModul(m_AnschlussDoseUnterMaus.ID).PositionX Then
+        ElseIf getModulUeberIDAnschlossDose(kabelAnschlussDoseMap.IDAnschlussDose).PositionX <> getModulUeberIDAnschlossDose(m_AnschlussDoseUnterMaus.IDAnschlussDose).PositionX Then
             kabelLinkeAnschlussDose = True
         ElseIf kabelAnschlussDoseMap.ID = m_AnschlussDoseUnterMaus.ID Then
             kabelLinkeAnschlussDose = True
@@ -153,9 +153,9 @@ Partial Public Class RoofElemente
 
             ' -1 means no box or no cable; those are skipped before the lookup.
             If modul.AnschlussDoseID = -1 Then Continue For
-            Dim anschlussDose As AnschlussDosePVModul = GetAnschlussDose(modul.AnschlussDoseID)
+            Dim anschlussDose As AnschlussDosePVModul = getAnschlussDoseUeberID(modul.AnschlussDoseID)
             If anschlussDose.KabelIDAnfang = -1 Then Continue For
-            If GetKabel(GetAnschlussDose(modul.AnschlussDoseID).KabelIDAnfang).FormDesKabels <> enumFormDesKabels.KabelAnfang Then Continue For
+            If getKabelUeberID(getAnschlussDoseUeberID(modul.AnschlussDoseID).KabelIDAnfang).FormDesKabels <> enumFormDesKabels.KabelAnfang Then Continue For
 
             kabelVorhanden = True
 
@@ -188,9 +188,9 @@ Partial Public Class RoofElemente
             If modul.PositionX <> minX Then Continue For
 
             If modul.AnschlussDoseID = -1 Then Continue For
-            Dim anschlussDose As AnschlussDosePVModul = GetAnschlussDose(modul.AnschlussDoseID)
+            Dim anschlussDose As AnschlussDosePVModul = getAnschlussDoseUeberID(modul.AnschlussDoseID)
             If anschlussDose.KabelIDEnde = -1 Then Continue For
-            If GetKabel(anschlussDose.KabelIDEnde).FormDesKabels <> enumFormDesKabels.KabelEnde Then Continue For
+            If getKabelUeberID(anschlussDose.KabelIDEnde).FormDesKabels <> enumFormDesKabels.KabelEnde Then Continue For
 
             kabelVorhanden = True
 

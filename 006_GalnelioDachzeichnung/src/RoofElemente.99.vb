@@ -218,11 +218,10 @@ Partial Public Class RoofElemente
     End Function
 
     ''' <summary>
-    ''' This reads the default indexed property of UserRoofComplete, with the orientation flag
-    ''' as its argument.
+    ''' This reads the module size of UserRoofComplete for the given orientation.
     ''' </summary>
     Friend Shared Function GetModulSize(ByVal target As Object, ByVal p_IstHochkant As Boolean) As Size
-        Return DirectCast(target, UserRoofComplete)(p_IstHochkant)
+        Return DirectCast(target, UserRoofComplete).ModulSizeEffektiv_mm(p_IstHochkant)
     End Function
 
     ''' <summary>

@@ -93,7 +93,6 @@ Partial Public Class RoofElemente
     Public Sub BeginUpdate()
     End Sub
 
-    Public Property BelegterBereich As RectangleF
 
     Public Function BerechneRoofTop() As Object
         Return Nothing
@@ -332,9 +331,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetAnschlussDose(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function GetArrayDachPositionInPixelLeftBottomIsZeroOnModulfield() As Object
         Return Nothing
@@ -394,9 +390,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetPVModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As RectangleF
         Return Nothing
@@ -696,9 +689,6 @@ Partial Public Class RoofElemente
         Return anzahl
     End Function
 
-    Public Function ModulfeldX(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function ModulplatzierungGesperrt() As Boolean
         Return False
@@ -890,9 +880,6 @@ Partial Public Class RoofElemente
     Public Sub RoofPointUnselectAll()
     End Sub
 
-    Public Function RoofScale(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property RoofShape As Control
 
@@ -980,8 +967,6 @@ Partial Public Class RoofElemente
     Public Sub SetRoofpoints(ByVal p1 As Object)
     End Sub
 
-    Public Sub SetScale(ByVal p1 As Object)
-    End Sub
 
     Public Sub SetSchienen(ByVal p1 As Object)
     End Sub
@@ -1281,7 +1266,6 @@ Partial Public Class RoofElemente
     Public Sub changeKabelColorBySelectionAndCreation()
     End Sub
 
-    Public Property checkContextMenu As Boolean
 
     Public Function checkWrStrang_Key(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         Return False
@@ -1375,9 +1359,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getAnschlussDoseMitID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getAnschlussDosePVModulVonModul(ByVal p1 As Object) As Object
         Return Nothing
@@ -1387,8 +1368,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub getAnschlussDoseZuModulOben(ByVal p1 As Object)
-    End Sub
 
     Public Function getAnzahlKabel() As Integer
         Return 0
@@ -1468,9 +1447,6 @@ Partial Public Class RoofElemente
 
     Public Property getLinienbreite As Single
 
-    Public Function getModulAnhandID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getModulControl(ByVal p1 As Object) As Object
         Return Nothing
@@ -1484,23 +1460,15 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property getOTWDrawingPen As Pen
 
     Public Property getOffsetGraphicsPathVorhandenerObjekteAmDach_mm As Single
 
-    Public Property getOuterRectOffset As RectangleF
 
-    Public Function getPVModulByID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getPVModulByName(ByVal p1 As Object) As Object
         Return Nothing
     End Function
 
-    Public Function getPVModulMitID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
         Return Nothing
@@ -1534,9 +1502,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getSelectedRaceway() As Object
-        Return Nothing
-    End Function
 
     Public Function getSelektiertePVModuleGraphicsPath(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Drawing2D.GraphicsPath
         Return Nothing
@@ -1596,9 +1561,6 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function isIntersect(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function isKabelAnfang(ByVal p1 As Object) As Boolean
         Return False
@@ -1751,7 +1713,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property pnlMainFromRoofElements As Object
 
     Public Sub pointToRoofPoint(ByVal p1 As Object)
     End Sub
@@ -1946,6 +1907,17 @@ Partial Public Class RoofElemente
         Public Function GetString(ByVal p_TextKey As String) As String
             Return Galnelio.Sprache.Sprache.getText(p_TextKey)
         End Function
+        ''' <summary>Text der Nummer, oder der Ersatztext, wenn die Sprache keinen hat.</summary>
+        Public Function getItemOrText(ByVal p_TextNr As Integer, ByVal p_Bereich As String, ByVal p_Ersatz As String) As String
+            Dim text As String = Galnelio.Sprache.Sprache.getText(p_TextNr)
+            If String.IsNullOrEmpty(text) Then Return p_Ersatz
+            Return text
+        End Function
+        Public ReadOnly Property RoofComplete As String
+            Get
+                Return "RoofComplete"
+            End Get
+        End Property
         Public ReadOnly Property Item(ByVal p_TextNr As Integer) As String
             Get
                 Return Galnelio.Sprache.Sprache.getText(p_TextNr)
@@ -2072,7 +2044,6 @@ Partial Public Class RoofElemente
     Public Sub PlaceModulAt(ByVal p1 As Object)
     End Sub
 
-    Public Property RoofIndex As Integer
 
     Public Property RoofSize As Single
 
@@ -2157,9 +2128,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function setRoofScale(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     ''' <summary>True, wenn die Position auf der freien Dachflaeche liegt und kein Dachobjekt sie belegt.</summary>
@@ -2167,7 +2135,7 @@ Partial Public Class RoofElemente
         If m_RoofRegionFree Is Nothing OrElse Not m_RoofRegionFree.IsVisible(p_Position) Then Return False
         If m_ListeStoerObjekte IsNot Nothing Then
             For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
-                If objekt.Bounds.Contains(Point.Round(p_Position)) Then Return False
+                If New Rectangle(objekt.Left, objekt.Top, objekt.Width, objekt.Height).Contains(Point.Round(p_Position)) Then Return False
             Next
         End If
         Return True
@@ -2204,7 +2172,129 @@ Partial Public Class RoofElemente
         Me.LeseSchattenEin(p_DatenDachzeichnung)
         Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
         Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
-        Me.FehlerhafteModuleEinlesen(p_DatenDachzeichnung)
     End Sub
+
+
+    ''' <summary>True, wenn sich die Strecken (x1,y1)-(x2,y2) und (x3,y3)-(x4,y4) schneiden; Beruehrung an den Enden zaehlt nicht.</summary>
+    Public Function isIntersect(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single,
+                                ByVal x3 As Single, ByVal y3 As Single, ByVal x4 As Single, ByVal y4 As Single) As Boolean
+        Dim nenner As Single = (x2 - x1) * (y4 - y3) - (y2 - y1) * (x4 - x3)
+        ' Parallele Strecken schneiden sich nicht.
+        If nenner = 0 Then Return False
+        Dim t As Single = ((x3 - x1) * (y4 - y3) - (y3 - y1) * (x4 - x3)) / nenner
+        Dim u As Single = ((x3 - x1) * (y2 - y1) - (y3 - y1) * (x2 - x1)) / nenner
+        Return t > 0 AndAlso t < 1 AndAlso u > 0 AndAlso u < 1
+    End Function
+
+    ''' <summary>Linker Rand des Modulfeldes mit der ID in mm, 0 wenn es das Feld nicht gibt.</summary>
+    Public Function ModulfeldX(ByVal p_ModulfeldID As Integer) As Decimal
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf.ID = p_ModulfeldID Then Return CDec(mf.Left_mm)
+        Next
+        Return 0
+    End Function
+
+    Private Shared Sub Log(ByVal p_Text As String)
+        System.Diagnostics.Trace.WriteLine(p_Text)
+    End Sub
+
+    ''' <summary>Vor dem Oeffnen des Dach-Kontextmenues: Eintraege passend zur Ansicht setzen.</summary>
+    Private Sub checkContextMenu(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.AnsichtGeandertUndSetztKontextMenue()
+        Me.checkBearbeitenItemAnzeigen()
+    End Sub
+
+    ''' <summary>Farbe der Linien von Sueden nach Westen/Norden in der Ausrichtungsanzeige.</summary>
+    Public ReadOnly Property getOTWDrawingPen As Color
+        Get
+            Return Color.DarkBlue
+        End Get
+    End Property
+
+    ''' <summary>Von Modulen belegte Flaeche der Zeichnung.</summary>
+    Public ReadOnly Property BelegterBereich As Region
+        Get
+            Dim bereich As New Region(Rectangle.Empty)
+            For Each modul As Controls.PVModul In Me.ListePVModule
+                bereich.Union(New Rectangle(modul.Left, modul.Top, modul.Width, modul.Height))
+            Next
+            Return bereich
+        End Get
+    End Property
+
+    ''' <summary>Abstand des aeusseren Rahmens um die Zeichnung in cm: die halbe Dachpunktgroesse.</summary>
+    Public ReadOnly Property getOuterRectOffset As Single
+        Get
+            Return Me.RoofpointSize_cm / 2
+        End Get
+    End Property
+
+    ''' <summary>Anschlussdose des Moduls, das ueber dem Modul der gegebenen Dose liegt.</summary>
+    Public Function getAnschlussDoseZuModulOben(ByVal p_AnschlussDose As Controls.AnschlussDosePVModul) As Controls.AnschlussDosePVModul
+        If p_AnschlussDose Is Nothing Then Return Nothing
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.IDAnschlussDose = p_AnschlussDose.IDAnschlussDose Then
+                Dim modulOben As Controls.PVModul = getPVModulLautRichtungVonReferenzModul(Galnelio.Typ.Richtung.OBEN, modul, Me.ListePVModule)
+                If modulOben Is Nothing Then Return Nothing
+                Return Me.getAnschlussDoseUeberID(modulOben.IDAnschlussDose)
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Das gerade bearbeitete Kabel der Kabeltrasse.</summary>
+    Public Property getSelectedRaceway As Controls.Kabel
+
+    ''' <summary>
+    ''' Setzt den Massstab der Zeichnung (Pixel je cm) und rechnet alle Elemente auf ihn um.
+    ''' </summary>
+    Public Sub SetScale(ByVal p_ScaleFactor As Single)
+        m_ScaleFactor = p_ScaleFactor
+        Dim x As Single = m_OffsetXTemp_cm
+        Dim y As Single = m_OffsetYTemp_cm
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            ScaleModul(modul, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            ScaleDachobjekt(objekt, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each schiene As Controls.Rail In Me.ListeSchienen
+            ScaleRail(schiene, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each haken As Controls.RafterPoint In Me.RafterPoints
+            ScaleRafterPoint(haken, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
+            ScaleDachkonstruktion(dk, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each buegel As Controls.Buegel In Me.ListeBuegel
+            ScaleBuegel(buegel, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each blech As Controls.Verblechung In Me.ListeVerblechungen
+            ScaleVerblechung(blech, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each dose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+            ScaleAnschlussDose(dose, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each kabel As Controls.Kabel In Me.listeKabel
+            ScaleKabel(kabel, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Vergroessert den Massstab um den Faktor; 1 rechnet die Elemente auf den aktuellen Massstab um.</summary>
+    Public Sub setRoofScale(ByVal p_Faktor As Single)
+        Me.SetScale(m_ScaleFactor * p_Faktor)
+    End Sub
+
+    Public Sub RoofScale(ByVal p_Faktor As Single)
+        Me.setRoofScale(p_Faktor)
+    End Sub
+
+    Private Shared ReadOnly Property LanguageItems As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
 
 End Class

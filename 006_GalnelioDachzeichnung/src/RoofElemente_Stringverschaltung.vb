@@ -155,11 +155,11 @@ Partial Public Class RoofElemente
     End Sub
 
     Private Sub ManuellesKabelAbbrechenItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-        manuellesKabelAbbrechen(Me)
+        ManuellesKabelAbbrechen()
     End Sub
 
     Private Sub ManuellesKabelAbschliessenItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-        manuellesKabelAbschliessen(Me)
+        ManuellesKabelAbschliessen()
     End Sub
 
 End Class

@@ -15,7 +15,6 @@ Partial Public Class UserRoofComplete
 
     Public Property Ausrichtung As Object
 
-    Public Property AutosSroll As Object
 
     Public Property BildGroesse As Single
 
@@ -84,7 +83,6 @@ Partial Public Class UserRoofComplete
 
     Public Property Drehwinkel As Single
 
-    Public Property Einstellungen As Object
 
     Public Property Fusspunkt As Object
 
@@ -102,13 +100,7 @@ Partial Public Class UserRoofComplete
 
     Public Property GetDachart As Object
 
-    Public Function GetModulGroesse_mm(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetModulsize(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property GetNeigung As Single
 
@@ -140,9 +132,6 @@ Partial Public Class UserRoofComplete
 
     
 
-    Public Function ModulGroesse(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property ModulMontage As Object
 
@@ -160,9 +149,6 @@ Partial Public Class UserRoofComplete
 
     Public Property PVAusrichtung As Object
 
-    Public Function PVModulSize(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property PfeilAnzeigen As Object
 
@@ -302,9 +288,6 @@ Partial Public Class UserRoofComplete
 
     Public Property getMaxDistanceY As Object
 
-    Public Function getModulGroesse(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property getPrimaerSystem As Object
 
@@ -442,5 +425,14 @@ Partial Public Class UserRoofComplete
             Return New SolidBrush(Me.ColorModulTraegerNichtSelektiert)
         End Get
     End Property
+
+
+    ''' <summary>Einstellungen der Darstellung: Module in der Gestellsystemansicht zeigen, Farbe der Dachkanten.</summary>
+    Public Class DarstellungsEinstellungen
+        Public Property ModuleImGestellsystemAnzeigen As Boolean = True
+        Public Property KantenFarbe As Color = Color.Black
+    End Class
+
+    Public Property Einstellungen As New DarstellungsEinstellungen()
 
 End Class
