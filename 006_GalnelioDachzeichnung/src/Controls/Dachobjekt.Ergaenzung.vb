@@ -1,0 +1,163 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Dachobjekt
+
+    Public Property Marking As Boolean
+
+    Public Function GetRealRegion(Optional ByVal p1 As Single = Nothing, Optional ByVal p2 As Single = Nothing) As System.Drawing.Region
+        Return Nothing
+    End Function
+
+    Public Function GetGraphicsPath_mm(ByVal p1 As Single, ByVal p2 As Single, ByVal p3 As Integer) As System.Drawing.Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function ptsDP2(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function ptsDP(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    Public Property Punkte As Object
+
+    Public Property PosX_cm As Object
+
+    Public Property GetGPointF As Object
+
+    Public Property PosY_cm As Object
+
+    Public Function GetDataDachobjekt(ByVal p1 As Boolean) As Global.Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Nothing
+    End Function
+
+    Public Property Farbe As Object
+
+    Public Property Hoehe As Object
+
+    Public Property Abstand As Object
+
+    Public Property Schattenwurf As Object
+
+    Public Property Bezeichnung As String
+
+    Public Property ObjektTyp As Object
+
+    Public Property RegionPx As Object
+
+    Public Function GetRegion(ByVal p1 As Integer, ByVal p2 As Integer) As Object
+        Return Nothing
+    End Function
+
+    Public Property GetRealPosition As System.Drawing.Point()
+
+    Public Property IsSelected As Boolean
+
+    Public Property Size As Object
+
+    Public Property intStartLocationX As Object
+
+    Public Property intStartLocationY As Object
+
+    Public Property Winkel As Object
+
+    Public Property Tag As Object
+
+    Public Property OriginalSize As Object
+
+    Public Property OriginalLocation As Object
+
+    Public Property AblationActive As Boolean
+
+    Public Property Bounds As Object
+
+    Public Property DisturbObjektType As Global.Galnelio.Dachzeichnung.enumDisturbObjektType
+
+    Public Function getDisturObjekt(ByVal p1 As Boolean) As Object
+        Return Nothing
+    End Function
+
+    Public Property getRelativeFormOriginCenterX As Object
+
+    Public Property getRelativeFormOriginCenterY As Object
+
+    Public Property WidthInUnit As Object
+
+    Public Property HeightInUnit As Object
+
+    Public Property RotationInDegree As Object
+
+    Public Property ObjectHeightInUnit As Object
+
+    Public Property LocationRelativeToFormOriginInUnit As Object
+
+    Public Sub moveRelative(ByVal p1 As Single, ByVal p2 As Single)
+    End Sub
+
+    Public Property hatVerschattung As Boolean
+
+    Public Property Verschattung As Object
+
+    Public Sub refreshDisplay()
+    End Sub
+
+    Public Property setSelected As Boolean
+
+    Public Sub BringToFront()
+    End Sub
+
+    Public Property toDatenDachobjekt As Global.Galnelio.Dachzeichnung.Data.Dachobjekt
+
+    Public Property Selektiert As Boolean
+
+    Public Property Abmessung As Object
+
+    ' MIXED
+    Public Function GetDispTurbObjektVertices(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function GetPixelVertices(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetItem(ByVal p1 As Boolean) As Object
+        Return Nothing
+    End Function
+
+    Public Property RealPosition As System.Drawing.PointF
+
+    Public Property OriginX_cm As Single
+
+    Public Property OriginY_cm As Single
+
+    Public Function ContainsPoint(ByVal p1 As Object) As Boolean
+        Return Nothing
+    End Function
+
+    Public Function istSelektiert() As Boolean
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function Eckpunkte(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    Public Property GroesseF As System.Drawing.SizeF
+
+    Public Property Ki As Object
+
+    Public Property getBoundingRechteckXInRoof As Single
+
+    Public Property getBoundingRechteckYInRoof As Single
+
+End Class
+
+End Namespace

@@ -1,0 +1,53 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Kabel
+
+    Public Sub initEntsprechendKontextMenü()
+    End Sub
+
+    Public Property IsSelected As Boolean
+
+    Public Property Spannungstraeger As Object
+
+    Public Property IstKabelSelektiert As Boolean
+
+    Public Property KabelID As Object
+
+    Public Sub SetzeStatusSelected(ByVal p1 As Boolean)
+    End Sub
+
+    Public Function getcableFrom() As Object
+        Return Nothing
+    End Function
+
+    Public Function getcableTo() As Object
+        Return Nothing
+    End Function
+
+    Public Function getTyp() As Object
+        Return Nothing
+    End Function
+
+    Public Property Placed As Object
+
+    Public Property AnlegeArtDesKabels As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
+
+    Public Sub SetDrawScale(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
+    End Sub
+
+    Public Property guid As Object
+
+    Public Property AnlegeArt As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
+
+    Public Property IDAnschlussDose As Object
+
+    Public Sub selectKabel(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property Selektiert As Boolean
+
+End Class
+
+End Namespace

@@ -1,0 +1,446 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class PVModul
+
+    Public Property ModulID As Integer
+
+    Public Function ShiftTasteGedrueckt() As Boolean
+        Return Nothing
+    End Function
+
+    Public Property IsModuleSelect As Boolean
+
+    Public Property ParentGeneratorEinheit As Object
+
+    Public Sub ToggleAusrichtung()
+    End Sub
+
+    Public Sub Invalidate()
+    End Sub
+
+    Public Property ToolTipText As Object
+
+    Public Property istMarkiert As Boolean
+
+    Public Property Moduldaten As Object
+
+    Public Property Size As System.Drawing.Size
+
+    Public Property WechselrichterSetzen As Object
+
+    Public Property IsSelectable As Boolean
+
+    Public Sub CreateGraphics()
+    End Sub
+
+    Public Sub ShowMenu()
+    End Sub
+
+    Public Sub OnSelectedChanged(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul, ByVal p2 As Boolean)
+    End Sub
+
+    Public Property zeichnungsModulgroesse As Object
+
+    Public Property locationInMM As System.Drawing.Point
+
+    Public Sub AddPVModul()
+    End Sub
+
+    Public Property getParent As Object
+
+    Public Sub drawImage()
+    End Sub
+
+    Public Sub initEntsprechendKontextMenü()
+    End Sub
+
+    Public Property IsSelected As Boolean
+
+    Public Property ModulGroesse As Object
+
+    Public Property textColor As System.Drawing.Color
+
+    Public Property colorBsp As Object
+
+    Public Function isStrangElement() As Boolean
+        Return Nothing
+    End Function
+
+    Public Property colorStrangFirstPdf As Object
+
+    Public Property bgColorStrangNotSet As System.Drawing.Brush
+
+    Public Property bgStrang As System.Drawing.Brush
+
+    Public Property textBrush As System.Drawing.Brush
+
+    Public Property colorStrangNotSet As System.Drawing.Color
+
+    Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
+    End Sub
+
+    Public Sub reSetHighLight()
+    End Sub
+
+    Public Property ImSichtbarenBereich As Boolean
+
+    Public Property BackgroundImage As System.Drawing.Image
+
+    Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
+        Return Nothing
+    End Function
+
+    Public Sub updateImageStrangverschaltung()
+    End Sub
+
+    Public Property Neigung_Grad As Double
+
+    Public Function NormiereWinkel(ByVal p1 As Double) As Double
+        Return Nothing
+    End Function
+
+    Public Property SizeScaled As System.Drawing.SizeF
+
+    Public Sub setzeContextMenu(ByVal p1 As System.Windows.Forms.ContextMenu)
+    End Sub
+
+    Public Property Info As Object
+
+    Public Function getPositionForRaster() As System.Drawing.Point
+        Return Nothing
+    End Function
+
+    Public Sub zeigeVerschiebung(ByVal p1 As Integer, ByVal p2 As Integer)
+    End Sub
+
+    Public Sub SetContextMenu(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul)
+    End Sub
+
+    Public Property LocationMM As System.Drawing.PointF
+
+    Public Property SizeMM As System.Drawing.SizeF
+
+    Public Property PVAusrichtung As Object
+
+    Public Property WidthMM As Single
+
+    Public Property HeightMM As Single
+
+    Public Property TopLeftCorner_mm As Object
+
+    Public Function GetModulNahAnMausPosition() As System.Drawing.Point
+        Return Nothing
+    End Function
+
+    Public Property RectAreaInMMx10 As System.Drawing.RectangleF
+
+    Public Property RightBottom As Object
+
+    Public Sub VerschattungAktualisieren()
+    End Sub
+
+    Public Sub ChangeControllable(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property index As Integer
+
+    Public Property GeneratorEinheit As Object
+
+    Public Property MPPTNummer As Integer
+
+    Public Property NummerStrang As Integer
+
+    Public Property NummerString As Integer
+
+    Public Property PositionInStrang As Integer
+
+    Public Property Orientierung As Global.Galnelio.Typ.Richtung
+
+    Public Sub setModulAllenWertenZu(ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As Global.Galnelio.Interface.Strangverschaltung.IWechselrichter, ByVal p4 As Integer, ByVal p5 As Integer, ByVal p6 As Integer, ByVal p7 As Global.Galnelio.Typ.Richtung, ByVal p8 As Boolean)
+    End Sub
+
+    Public Property Markiert As Boolean
+
+    Public Property Tag As Object
+
+    Public Property IstHochformat As Boolean
+
+    Public Sub SetSelectedOhneBildUpdate(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property Bild As System.Drawing.Image
+
+    Public Property PositionImRaster As Object
+
+    Public Property AbstandInMM As System.Drawing.Size
+
+    Public Sub AddQuerlattung(ByVal p1 As Object)
+    End Sub
+
+    Public Sub Refresh()
+    End Sub
+
+    Public Property Verschaltet As Boolean
+
+    Public Sub UpdateModul(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point)
+    End Sub
+
+    Public Property Selektiert As Boolean
+
+    Public Property Position As Object
+
+    Public Property ModulSize As System.Drawing.SizeF
+
+    Public Sub UpdateModulBild()
+    End Sub
+
+    Public Property ModulBild As System.Drawing.Image
+
+    Public Property IstSichtbar As Boolean
+
+    Public Property KantenAbstand As Integer
+
+    Public Property LabelID As Integer
+
+    Public Property GetPositonInCM As System.Drawing.Point
+
+    Public Sub MarkiereFarbe(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property setSelected As Boolean
+
+    Public Property parentRect As Object
+
+    Public Property fi_internNumberWR As Integer
+
+    Public Property StrangNummer As Object
+
+    Public Property coordUnscaled As Object
+
+    ' MIXED
+    Public Function GetGraphicsPath(Optional ByVal p1 As Object = Nothing, Optional ByVal p2 As Object = Nothing) As System.Drawing.Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Property Position_mm As System.Drawing.Point
+
+    Public Function GetGraphicPathPVModule(ByVal p1 As System.Drawing.PointF, ByVal p2 As System.Drawing.SizeF) As System.Drawing.Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Property reihenFolge As Object
+
+    Public Property PVModulIdentifikation As Object
+
+    Public Property Auslegungsrichtung As Global.Galnelio.Typ.Richtung
+
+    ' MIXED
+    Public Function istSelektiert() As Boolean
+        Return Nothing
+    End Function
+
+    Public Property Pos_mm As Object
+
+    Public Property Kopie As Integer
+
+    Public Property AnschlussDoseID As Integer
+
+    Public Property ModulTyp As Boolean
+
+    Public Property getRechteck As Object
+
+    Public Property Raumposition_Ursprung As Object
+
+    Public Property Ausrichtung As Integer
+
+    Public Sub setContextMenuStrangverschaltung()
+    End Sub
+
+    Public Sub changeColor()
+    End Sub
+
+    Public Property siteLocation As Object
+
+    Public Property ModulNr As Object
+
+    Public Sub setStrangPosition(ByVal p1 As Integer)
+    End Sub
+
+    Public Property Querformat As Boolean
+
+    Public Property Abmessung As Object
+
+    Public Property GetX As Integer
+
+    Public Property GetX2 As Integer
+
+    Public Property GetY2 As Integer
+
+    Public Property GetY As Integer
+
+    Public Property GetiId As Integer
+
+    Public Sub SetAnschlussDoseId(ByVal p1 As Object)
+    End Sub
+
+    Public Property X As Integer
+
+    Public Property Y As Integer
+
+    Public Property Modulabstand As Object
+
+    Public Property Modulausrichtung As Object
+
+    Public Property positionInPixel As System.Drawing.Point
+
+    Public Property positionXInPixel As Single
+
+    Public Property positionYInPixel As Single
+
+    Public Sub Show()
+    End Sub
+
+    Public Property MitVerschattung As Boolean
+
+    Public Property MitStrangverschaltung As Boolean
+
+    Public Property ModulIsSelected As Boolean
+
+    Public Property Originalbild As System.Drawing.Image
+
+    Public Property TopmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Property LeftmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Property HeightMitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Sub Focus()
+    End Sub
+
+    Public Function getModulIstSelektiert() As Boolean
+        Return Nothing
+    End Function
+
+    Public Function getModulHatFehler() As Boolean
+        Return Nothing
+    End Function
+
+    Public Sub setModulBild(ByVal p1 As System.Drawing.Image)
+    End Sub
+
+    Public Function getModulBildCopy() As System.Drawing.Image
+        Return Nothing
+    End Function
+
+    Public Property isActiveModul As Boolean
+
+    Public Property pvmodul_name As String
+
+    Public Property ModulIndex As Integer
+
+    Public Sub setzeStatikBerechnungGueltig(ByVal p1 As Boolean)
+    End Sub
+
+    Public Sub aktiviereStatikBerechnung_memberReset()
+    End Sub
+
+    Public Property getModulabmessungenInCM_Horizontal As Single
+
+    Public Property getModulabmessungenInCM_Vertikal As Single
+
+    Public Property Anzahl As Object
+
+    Public Property Anstellwinkel As Object
+
+    Public Property gewaelterWR As Object
+
+    Public Property PVParkName As Object
+
+    Public Sub setRasterWerte(ByVal p1 As Object)
+    End Sub
+
+    Public Function getPosiAufLeinwand() As Object
+        Return Nothing
+    End Function
+
+    Public Property FortlaufendeNummer As Integer
+
+    Public Property Nummer As Object
+
+    Public Property NummerierungsRichtung As Global.Galnelio.Typ.Richtung
+
+    Public Property transparent As Boolean
+
+    Public Property intID As Integer
+
+    Public Property istModulFehlerhaft As Boolean
+
+    Public Sub SetModulDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Boolean)
+    End Sub
+
+    Public Property ReflectionOn As Object
+
+    Public Property IntZusatzdaemmung As Object
+
+    Public Property ModulAussparungOben_cm As Object
+
+    Public Property ModulAussparungLinksRechts_cm As Object
+
+    Public Property HasCards As Boolean
+
+    Public Sub removeCards()
+    End Sub
+
+    Public Property InvNr As Object
+
+    Public Property StringNr As Object
+
+    Public Property PVModulID As Object
+
+    Public Property Version As Object
+
+    Public Property setModulTyp As Object
+
+    Public Property getPointsInMM As Object
+
+    Public Property angle_deg As Object
+
+    Public Sub Auswaehlen(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property moved As Boolean
+
+    Public Property Rectangle As Object
+
+    Public Property Richtung As Global.Galnelio.Typ.Richtung
+
+    Public Property RasterPosition As Object
+
+    Public Property StrangPosition As Integer
+
+    Public Property WR_Index As Integer
+
+    Public Property StrangVerschaltungsIndex As Integer
+
+    Public Property PositionY As Integer
+
+    Public Property PositionX As Integer
+
+    Public Sub onClick()
+    End Sub
+
+    Public Function getRegionRealOnRoof() As System.Drawing.Region
+        Return Nothing
+    End Function
+
+    Public Property modulAbstandInMM As System.Drawing.Size
+
+    Public Property sizeInPixel As System.Drawing.SizeF
+
+    Public Property isSpecialObject As Boolean
+
+End Class
+
+End Namespace

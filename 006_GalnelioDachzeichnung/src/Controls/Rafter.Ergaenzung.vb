@@ -1,0 +1,13 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Rafter
+
+    Public Property Position_mm As Object
+
+    Public Property Size_mm As System.Drawing.SizeF
+
+End Class
+
+End Namespace

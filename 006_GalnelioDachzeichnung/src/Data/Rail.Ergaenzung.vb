@@ -1,0 +1,21 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Data
+
+Partial Class Rail
+
+    Public Property Art As Global.Galnelio.Dachzeichnung.enumArtDerSchiene
+
+    Public Property typ As Object
+
+    Public Property GetiId As Integer
+
+    Public Property GetIsSelected As Boolean
+
+    Public Property Size As Object
+
+    Public Property SchienenPosition As Object
+
+End Class
+
+End Namespace
