@@ -4,6 +4,10 @@ Namespace Controls
 
 Partial Class Kabel
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Public Sub initEntsprechendKontextMenü()
     End Sub
 

@@ -4,6 +4,10 @@ Namespace Data
 
 Partial Class Dachkonstruktion
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Public Property Art As Global.Galnelio.Typ.Dachkonstruktion
 
 End Class

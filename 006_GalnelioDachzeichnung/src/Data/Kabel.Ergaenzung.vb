@@ -4,6 +4,10 @@ Namespace Data
 
 Partial Class Kabel
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Public Property AnlageArt As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
 
     Public Property Form As Global.Galnelio.Dachzeichnung.enumFormDesKabels

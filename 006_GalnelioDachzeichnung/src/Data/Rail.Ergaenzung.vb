@@ -4,6 +4,10 @@ Namespace Data
 
 Partial Class Rail
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Public Property Art As Global.Galnelio.Dachzeichnung.enumArtDerSchiene
 
     Public Property typ As Object
