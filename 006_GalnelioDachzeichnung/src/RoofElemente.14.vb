@@ -157,7 +157,7 @@ Partial Public Class RoofElemente
         ' branch runs.
         If p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
             SetDachkonstruktion(True)
-        ElseIf getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
+        ElseIf p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
             SetDachkonstruktion(True)
         ElseIf IstBlechdach(p_DatenDachzeichnung) AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.BLECHDACH).Count = 0 Then
             SetDachkonstruktion(True)

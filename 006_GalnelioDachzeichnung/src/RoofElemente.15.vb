@@ -168,7 +168,7 @@ Partial Public Class RoofElemente
                 ' projektionPfad only collects the paths of boxes already accepted, so each new
                 ' box is tested against Dachflaeche and those earlier boxes. A box without a
                 ' matched module is dropped even if it passes this test.
-                If Not PfadUeberschneidetSich(Me.Dachflaeche, projektionPfad, dummyDose.Pfad, False) Then
+                If Not pfadeUeberschneidenSich(Me.Dachflaeche, projektionPfad, dummyDose.Pfad, False) Then
                     If gefunden Then
                         listeAnschlussDosenPVModul.Add(dummyDose)
                         projektionPfad.AddPath(dummyDose.Pfad, False)

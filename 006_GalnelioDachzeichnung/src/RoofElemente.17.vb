@@ -156,7 +156,7 @@ Partial Public Class RoofElemente
             ' default marker size.
             halfSize = m_RoofpointSize_cm / 2
             If m_RoofpointsControls.Count > 0 Then
-                halfSize = m_RoofpointsControls(0).Size_cm / 2
+                halfSize = m_RoofpointsControls(0).Size_cm.Width / 2
             End If
 
             If pts.Length > 1 Then

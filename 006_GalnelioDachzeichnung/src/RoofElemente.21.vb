@@ -71,7 +71,7 @@ Partial Public Class RoofElemente
 
     Public Sub toDatenDachzeichnungSchatten(ByRef r_datenDachzeichnung As Data.Dachzeichnung)
         'spezielle Objekt bzw. Schatten der Module in Dacheditor in Data.Dachzeichnung aktualisieren
-        Dim schatten As List(Of Data.ModulSchatten) = getSchatten()
+        Dim schatten As List(Of Data.Shadow) = getSchatten()
         r_datenDachzeichnung.setSchatten(schatten)
     End Sub
 
@@ -94,12 +94,12 @@ Partial Public Class RoofElemente
                 If m_ListeDachkonstruktion.Count > 0 Then
 
                     'Dachkonstruktion hinzufügen
-                    Dim neueDachkons As Dachkonstruktion
+                    Dim neueDachkons As Controls.Dachkonstruktion
 
-                    For Each dk As Dachkonstruktion In m_ListeDachkonstruktion
+                    For Each dk As Controls.Dachkonstruktion In m_ListeDachkonstruktion
                         ' A fresh instance takes the rotated corner, so the element in
                         ' m_ListeDachkonstruktion keeps its own coordinates.
-                        neueDachkons = New Dachkonstruktion
+                        neueDachkons = New Controls.Dachkonstruktion
                         ' Only the corner at index 1 of the generated points becomes the new top
                         ' corner. It is rotated by the parent roof's Drehwinkel, so parentRoof
                         ' must be set before this runs.
@@ -202,8 +202,8 @@ Partial Public Class RoofElemente
         If listeQuerlattung IsNot Nothing AndAlso listeQuerlattung.Count > 0 Then
             r_DatenDachzeichnung.Querlattung = New List(Of Data.Dachkonstruktion)
 
-            For Each dk As Dachkonstruktion In listeQuerlattung
-                Dim elemente As New Dachkonstruktion
+            For Each dk As Controls.Dachkonstruktion In listeQuerlattung
+                Dim elemente As New Controls.Dachkonstruktion
                 ' Same corner calculation as for the roof construction: index 1 of the points,
                 ' rotated by parentRoof.Drehwinkel.
                 elemente.EckpunktOben = Me.erzeugeEckpunkteEinesObjekts(dk.EckpunktOben.X, dk.EckpunktOben.Y, dk.Size.Height, dk.Size.Width, parentRoof.Drehwinkel, False, 180)(1)

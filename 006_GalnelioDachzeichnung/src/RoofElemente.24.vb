@@ -191,7 +191,7 @@ Partial Public Class RoofElemente
                         Me.m_ModulfeldID = -1
                     Else
                         'mit der Mouse über ein Modulfeld
-                        Me.m_ModulfeldID = Me.GetModulfeldID(Me.m_ModulUnterMaus.Modul)
+                        Me.m_ModulfeldID = Me.GetModulfeldID(Me.m_ModulUnterMaus.ID)
                     End If
                 End If
                 Exit Select

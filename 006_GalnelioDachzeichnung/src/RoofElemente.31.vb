@@ -74,7 +74,7 @@ Partial Public Class RoofElemente
             mf_erstes.AnzahlModulY_Vertikal = 1
             mf_erstes.ModulAbmessungen_mm = pvm.sizeInMM
             mf_erstes.ModulDistanz_mm = ModulfeldDistanz(pvm)
-            mf_erstes.arrPVmodule.Add(pvm)
+            mf_erstes.arrPVmodule.Add(pvm.ID)
             mf_erstes.ModulTyp = pvm.ModulTyp
             m_ListeModulFelder.Add(mf_erstes)
          Else
@@ -103,7 +103,7 @@ Partial Public Class RoofElemente
                         mf_neu.AnzahlModulX_Horizontal = 1
                         mf_neu.AnzahlModulY_Vertikal = 1
                         mf_neu.ModulAbmessungen_mm = pvm.sizeInMM
-                        mf_neu.arrPVmodule.Add(pvm)
+                        mf_neu.arrPVmodule.Add(pvm.ID)
                         mf_neu.ModulDistanz_mm = ModulfeldDistanz(pvm)
                         mf_neu.ModulTyp = pvm.ModulTyp
                         m_ListeModulFelder.Add(mf_neu)
@@ -119,7 +119,7 @@ Partial Public Class RoofElemente
                   mf_zeile.AnzahlModulX_Horizontal = 1
                   mf_zeile.AnzahlModulY_Vertikal = 1
                   mf_zeile.ModulAbmessungen_mm = pvm.sizeInMM
-                  mf_zeile.arrPVmodule.Add(pvm)
+                  mf_zeile.arrPVmodule.Add(pvm.ID)
                   mf_zeile.ModulDistanz_mm = ModulfeldDistanz(pvm)
                   mf_zeile.ModulTyp = pvm.ModulTyp
                   m_ListeModulFelder.Add(mf_zeile)

@@ -176,7 +176,7 @@ Partial Public Class RoofElemente
         End If
 
         If Not Me.listeAnschlussDosenPVModul Is Nothing Then
-            For Each vAnschlussDose As AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+            For Each vAnschlussDose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
                 vAnschlussDose.initEntsprechendKontextMenü()
             Next
 

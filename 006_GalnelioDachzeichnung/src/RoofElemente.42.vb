@@ -17,8 +17,8 @@ Partial Public Class RoofElemente
         Dim noneSelected As Boolean
         For j = 0 To m_ListeStoerObjekte.Count - 1
             If m_ListeStoerObjekte(j).IsSelected Then
-                SetDisturbObjectSelected(m_ListeStoerObjekte(j).ID, False)
-                RaiseEvent eventSelectedStoerobjectChanged(Me, EventArgs.Empty, ListeStoerObjekte(j), False)
+                SetDisturbObjectSelected(m_ListeStoerObjekte(j), False)
+                RaiseEvent eventSelectedStoerobjectChanged(Me, EventArgs.Empty, ListeStoerObjekte(j).ID, False)
                 noneSelected = True
             End If
         Next

@@ -186,9 +186,9 @@ Partial Public Class RoofElemente
         ' Both branches differ only in the flag, which is True when the box under the mouse is
         ' already an active start point.
         If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseUeberID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
-            initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            AnfangsKabelErzeugen(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
-            initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(m_AnschlussDoseUnterMaus, False, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            AnfangsKabelErzeugen(m_AnschlussDoseUnterMaus, False, enumAnlegeArtDesKabels.Benutzerdefiniert)
 
         End If
         Me.Refresh()
@@ -199,10 +199,10 @@ Partial Public Class RoofElemente
         ' The flag again reports whether the box is already an active start point, not an end
         ' point.
         If istAnschlussDoseSchonAktivierterAnfangsPunkt(Me, getAnschlussDoseUeberID(m_AnschlussDoseUnterMaus.AnschlussDoseID)) Then
-            initialisiereAnschlussDoseAlsEndPunktEinesStranges(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            EndKabelErzeugen(m_AnschlussDoseUnterMaus, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
 
-            initialisiereAnschlussDoseAlsEndPunktEinesStranges(m_AnschlussDoseUnterMaus, False, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            EndKabelErzeugen(m_AnschlussDoseUnterMaus, False, enumAnlegeArtDesKabels.Benutzerdefiniert)
 
         End If
 

@@ -78,11 +78,11 @@ Partial Public Class RoofElemente
 
         ' Pairing needs at least two modules in each unit. With fewer, nothing is swapped and
         ' no event is raised.
-        If DirectCast(TauschModul.GeneratorEinheit, Controls.IGeneratorEinheit).PV_Module.Length <= 1 Then
+        If DirectCast(TauschModul.GeneratorEinheit, Controls.IGeneratorEinheit).PV_Module.Count <= 1 Then
             Exit Sub
         End If
 
-        If DirectCast(gesuchtesModul.GeneratorEinheit, Controls.IGeneratorEinheit).PV_Module.Length <= 1 Then
+        If DirectCast(gesuchtesModul.GeneratorEinheit, Controls.IGeneratorEinheit).PV_Module.Count <= 1 Then
             Exit Sub
         End If
 

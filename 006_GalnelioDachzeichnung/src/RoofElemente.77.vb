@@ -265,7 +265,7 @@ Partial Public Class RoofElemente
             rechteckMittelpunkt = New PointF(CSng(p_Modul.sizeInMM.Width / 3 * 2 + (sizeAnschlussDose.Width) / 2), CSng(p_Modul.sizeInMM.Height / 2 + (sizeAnschlussDose.Height) / 2))
         End If
 
-        alteAnschlussDose = CType(Me.getAnschlussDosePVModul(p_Modul.Name), Controls.AnschlussDosePVModul)
+        alteAnschlussDose = CType(Me.getAnschlussDoseFuerModul(p_Modul.Name), Controls.AnschlussDosePVModul)
 
         ' Half of the outer frame offset times ten, scaled. For example, an offset of 4 at scale 1
         ' gives 20.

@@ -112,7 +112,7 @@ Partial Public Class RoofElemente
         ' Anfang des Strangs
         prevModul = getModulMitKleinsterFortlaufenderStrangNummerAusListe(liste_pvModule)
         If prevModul IsNot Nothing Then
-            Me.KabelStrangAnfangAnlegen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
+            Me.AnfangsKabelErzeugen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         ' With zero or one module this loop does not run, so only start and end cables can be
@@ -133,7 +133,7 @@ Partial Public Class RoofElemente
         ' Ende des Strangs
         prevModul = getModulMitGroessterFortlaufenderStrangNummerAusListe(liste_pvModule)
         If prevModul IsNot Nothing Then
-            Me.KabelStrangEndeAnlegen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
+            Me.EndKabelErzeugen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         Me.deSelectKabel()

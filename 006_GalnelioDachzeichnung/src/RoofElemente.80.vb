@@ -162,7 +162,7 @@ Partial Public Class RoofElemente
 
 		If _modulItem IsNot Nothing Then
 			''Anfang mit dem Modul mit der kleinsten Fortlaufenden Nummer
-			Me.AnfangsverbindungErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
+			Me.AnfangsKabelErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
 		End If
 
 		''Anschlüsse der aufeinanderfolgenden Module verbinden
@@ -186,7 +186,7 @@ Partial Public Class RoofElemente
 
 		If _modulItem IsNot Nothing Then
 			''Ende mit dem Modul mit der größten Fortlaufenden Nummer
-			Me.EndverbindungErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
+			Me.EndKabelErzeugen(Me.getAnschlussDoseUeberID(_modulItem.AnschlussDoseID), True, enumAnlegeArtDesKabels.Automatisch)
 		End If
 
 		' The display is refreshed once, after all cables exist.

@@ -32,7 +32,7 @@ Partial Public Class RoofElemente
         ' Guards against an empty string, which has no first module.
         If modulOben IsNot Nothing Then
             ' Kabelanfang setzen
-            setzeKabelAnfang(getAnschlussDoseFuerModul(modulOben.Name), False, enumAnlegeArtDesKabels.Automatisch)
+            AnfangsKabelErzeugen(getAnschlussDoseFuerModul(modulOben.Name), False, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         Dim AnschlussDoseModulAnfang As AnschlussDosePVModul
@@ -48,7 +48,7 @@ Partial Public Class RoofElemente
                 CType(getAnschlussDoseFuerModul(listePVModule(i + 1).Name), AnschlussDosePVModul)
 
             ' Kabel einfügen
-            setzeKabel(AnschlussDoseModulAnfang, AnschlussDoseModulEnde, _
+            KabelAuslegungsVarianteEinzelModuleQuerkant(AnschlussDoseModulAnfang, AnschlussDoseModulEnde, _
                        listePVModule(i), listePVModule(i + 1), enumAnlegeArtDesKabels.Automatisch)
         Next
 
@@ -57,7 +57,7 @@ Partial Public Class RoofElemente
 
         If modulOben IsNot Nothing Then
             ' Kabelende setzen
-            setzeKabelEnde(getAnschlussDoseFuerModul(modulOben.Name), False, enumAnlegeArtDesKabels.Automatisch)
+            EndKabelErzeugen(getAnschlussDoseFuerModul(modulOben.Name), False, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         ' The display is refreshed once, after the start, all the cables and the end are placed.

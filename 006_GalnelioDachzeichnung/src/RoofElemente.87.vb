@@ -112,7 +112,7 @@ Partial Public Class RoofElemente
 
     Public Function istModulHochkant(p_Modul As PVModul) As Boolean
         Dim m_Anschlussdose = getAnschlussDoseUeberID(p_Modul.IDAnschlussDose)
-        Dim m_Kabel As GespanntesKabel
+        Dim m_Kabel As Kabel
 
         ' Returns True as soon as either pole's cable end has its second point lower (greater Y)
         ' than its first. Without a matching cable end it falls through to the Boolean default

@@ -35,7 +35,7 @@ Partial Public Class RoofElemente
         For Each loeschKabel As Controls.Kabel In zuLoeschendeKabel
             ' Connection sockets still naming the removed cable are reset to -1, so no socket
             ' keeps pointing at a cable that is gone.
-            For Each dose As AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+            For Each dose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
                 If dose.KabelIDEingang = loeschKabel.KabelID Then
                     dose.KabelIDEingang = -1
                 End If

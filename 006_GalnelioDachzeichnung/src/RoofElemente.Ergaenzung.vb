@@ -31,8 +31,6 @@ Partial Public Class RoofElemente
 
     Public Property AktuellesKabel As Object
 
-    Public Sub AnfangsverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p1 As Object)
     End Sub
@@ -108,9 +106,6 @@ Partial Public Class RoofElemente
 
     Public Property Bereich As RectangleF
 
-    Public Function BereinigeRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Sub BereiteStrangverschaltungVor()
     End Sub
@@ -171,9 +166,6 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function ChkDachobjektAusserhalbRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Sub CleanupRoofModuleAfterStatikBerechnung()
     End Sub
@@ -220,7 +212,6 @@ Partial Public Class RoofElemente
 
     Public Property DachRechteck As RectangleF
 
-    Public Property DachRegion As Region
 
     Public Property Dach_Modus As Boolean
 
@@ -281,8 +272,6 @@ Partial Public Class RoofElemente
     Public Sub EndUpdate()
     End Sub
 
-    Public Sub EndverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
 
@@ -311,7 +300,6 @@ Partial Public Class RoofElemente
 
     Public Property FrameAbstandUnten_cm As Single
 
-    Public Property FreieDachRegion As Region
 
     Public Function FromDisplayToPhysical(ByVal p1 As Object) As Object
         Return Nothing
@@ -344,9 +332,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetDachRegion() As Region
-        Return Nothing
-    End Function
 
     Public Function GetDachausschnitte(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
         Return Nothing
@@ -391,13 +376,10 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As RectangleF
+    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Rectangle
         Return Nothing
     End Function
 
-    Public Function GetRealRegion() As Region
-        Return Nothing
-    End Function
 
     Public Function GetRectangleFSichtbarerBereich() As RectangleF
         Return Nothing
@@ -415,7 +397,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property GetRegion As Region
 
     Public Function GetSchattenFarbe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
         Return Nothing
@@ -478,17 +459,8 @@ Partial Public Class RoofElemente
 
     Public Property IsNewRoof As Boolean
 
-    Public Function IsPathIntersectingObjects(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsRegionInsideRoof(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsRegionIntersectingRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property IsReplacingPVModulEinheitenInStrangverschaltung As Boolean
 
@@ -508,13 +480,7 @@ Partial Public Class RoofElemente
 
     Public Property IstAbgeleitet As Boolean
 
-    Public Function IstBereichFrei(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IstBereichInnerhalb(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function IstBlechdach(ByVal p1 As Object) As Boolean
         Return False
@@ -555,11 +521,7 @@ Partial Public Class RoofElemente
     Public Sub KabelSpeichern()
     End Sub
 
-    Public Sub KabelStrangAnfangAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub KabelStrangEndeAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub KableAnlegenUndVerbinden(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
     End Sub
@@ -740,12 +702,7 @@ Partial Public Class RoofElemente
     Public Sub PVmodulUnselectAll()
     End Sub
 
-    Public Sub PasstAufsDach(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
-    Public Function PfadUeberschneidetSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property PictureBoxDach As PictureBox
 
@@ -785,7 +742,6 @@ Partial Public Class RoofElemente
     Public Sub RaiseDachelementChangedEvent(ByVal p1 As Object)
     End Sub
 
-    Public Property RandRegion As Region
 
     Public Property Randabstand As Single
 
@@ -815,11 +771,7 @@ Partial Public Class RoofElemente
     Public Sub RefreshTableLayout()
     End Sub
 
-    Public Property RegionFreeUnselect As Region
 
-    Public Function RegionIsInRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
     Public Sub RemovePVModulsWithWert1(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -858,9 +810,6 @@ Partial Public Class RoofElemente
     Public Sub RoofAusblendungLoeschen()
     End Sub
 
-    Public Function RoofControlToPVModulToAnschlussDose(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
@@ -1059,7 +1008,6 @@ Partial Public Class RoofElemente
 
     Public Property Ueberstand_mm As Single
 
-    Public Property UnvalidRegion As Region
 
     Public Sub UpdateDachRegion()
     End Sub
@@ -1355,18 +1303,12 @@ Partial Public Class RoofElemente
 
     Public Property gesamtBreite As Single
 
-    Public Function getAnschlussDoseFuerModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function getAnschlussDosePVModulVonModul(ByVal p1 As Object) As Object
         Return Nothing
     End Function
 
-    Public Function getAnschlussDosePVModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function getAnzahlKabel() As Integer
@@ -1413,9 +1355,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getFreieRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Property getGapBottom As Object
 
@@ -1541,11 +1480,7 @@ Partial Public Class RoofElemente
 
     Public Property i_Ruhepunkt As Object
 
-    Public Sub initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub initialisiereAnschlussDoseAlsEndPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Function isAnschlussdosenClockwise(ByVal p1 As Object) As Boolean
         Return False
@@ -1582,9 +1517,6 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function istAusserhalbDach(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property istHintergrundbildGeladen As Boolean
 
@@ -1705,9 +1637,6 @@ Partial Public Class RoofElemente
 
     Public Property panelOffset As Single
 
-    Public Function pfadeUeberschneidenSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function pictureBoxRoof_MouseDown(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
@@ -1808,14 +1737,8 @@ Partial Public Class RoofElemente
     Public Sub setzeAufstaenderung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub setzeKabelAnfang(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub setzeKabelEnde(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub setzeKabel(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub setzeMarkierung(ByVal p1 As Object)
     End Sub
@@ -2296,5 +2219,158 @@ Partial Public Class RoofElemente
             Return s_SprachTexte
         End Get
     End Property
+
+
+    ''' <summary>Flaeche des Daches (Umriss der Dachpunkte).</summary>
+    Public ReadOnly Property DachRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    Public Function GetDachRegion() As Region
+        Return m_RoofRegion
+    End Function
+
+    Public ReadOnly Property GetRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    ''' <summary>Gueltige Dachflaeche: Dach ohne Ueberstaende.</summary>
+    Public Function GetRealRegion() As Region
+        Return m_RoofRegionValid
+    End Function
+
+    ''' <summary>Freie Dachflaeche: gueltige Flaeche ohne Dachobjekte.</summary>
+    Public ReadOnly Property FreieDachRegion As Region
+        Get
+            Return m_RoofRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Der Teil der Region, der auf der freien Dachflaeche liegt.</summary>
+    Public Function getFreieRegion(ByVal p_Region As Region) As Region
+        Dim frei As Region = p_Region.Clone()
+        If m_RoofRegionFree IsNot Nothing Then frei.Intersect(m_RoofRegionFree)
+        Return frei
+    End Function
+
+    Public ReadOnly Property RandRegion As Region
+        Get
+            Return m_RandRegion
+        End Get
+    End Property
+
+    Public ReadOnly Property RegionFreeUnselect As Region
+        Get
+            Return m_RoofUnselectedRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Ungueltige Bereiche (Raender), beim Aktualisieren der Regionen gesammelt.</summary>
+    Public Property UnvalidRegion As New Region(Rectangle.Empty)
+
+    ''' <summary>Die Region beschraenkt auf die Dachflaeche.</summary>
+    Public Function BereinigeRegion(ByVal p_Region As Region) As Region
+        Dim bereinigt As Region = p_Region.Clone()
+        If m_RoofRegion IsNot Nothing Then bereinigt.Intersect(m_RoofRegion)
+        Return bereinigt
+    End Function
+
+    ''' <summary>True, wenn die Region ganz auf dem Dach liegt.</summary>
+    Public Function PasstAufsDach(ByVal p_Region As Region, ByVal p_DachRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_DachRegion)
+    End Function
+
+    Public Function RegionIsInRegion(ByVal p_Region As Region, ByVal p_Umgebung As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_Umgebung)
+    End Function
+
+    Public Function IsRegionInsideRoof(ByVal p_Region As Region, ByVal p_RoofRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_RoofRegion)
+    End Function
+
+    ''' <summary>True, wenn sich die beiden Regionen ueberdecken.</summary>
+    Public Function IsRegionIntersectingRegion(ByVal p_Region1 As Region, ByVal p_Region2 As Region) As Boolean
+        If p_Region1 Is Nothing OrElse p_Region2 Is Nothing Then Return False
+        Dim schnitt As Region = p_Region1.Clone()
+        schnitt.Intersect(p_Region2)
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad ein Objekt aus dem Pfad der vorhandenen Objekte beruehrt.</summary>
+    Public Function IsPathIntersectingObjects(ByVal p_Graphics As Graphics, ByVal p_Objekte As Drawing2D.GraphicsPath, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Objekte Is Nothing OrElse p_Pfad Is Nothing Then Return False
+        Dim schnitt As New Region(p_Objekte)
+        schnitt.Intersect(New Region(p_Pfad))
+        Return Not schnitt.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz in der gueltigen Region liegt.</summary>
+    Public Function IstBereichFrei(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), p_GueltigeRegion)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz im Dachumriss liegt.</summary>
+    Public Function IstBereichInnerhalb(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), New Region(p_DachPfad))
+    End Function
+
+    ''' <summary>True, wenn ein Teil des Pfades ausserhalb der gueltigen Dachflaeche liegt.</summary>
+    Public Function istAusserhalbDach(ByVal p_Graphics As Graphics, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_PfadVerschoben As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        Dim ausserhalb As New Region(p_PfadVerschoben)
+        If m_RoofRegionValid IsNot Nothing Then ausserhalb.Exclude(m_RoofRegionValid)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad eines Dachobjekts aus der Region hinausragt.</summary>
+    Public Function ChkDachobjektAusserhalbRegion(ByVal p_Dach As RoofElemente, ByVal p_Graphics As Graphics, ByVal p_Region As Region, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        If p_Region Is Nothing Then Return True
+        Dim ausserhalb As New Region(p_Pfad)
+        ausserhalb.Exclude(p_Region)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn sich die Flaechen der beiden Pfade schneiden.</summary>
+    Public Function pfadeUeberschneidenSich(ByVal p_Flaeche As Object, ByVal p_Pfad1 As Drawing2D.GraphicsPath, ByVal p_Pfad2 As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Pfad1 Is Nothing OrElse p_Pfad2 Is Nothing Then Return False
+        Dim schnitt As New Region(p_Pfad1)
+        schnitt.Intersect(New Region(p_Pfad2))
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+
+    ''' <summary>Anschlussdose des Moduls mit dem Namen.</summary>
+    Public Function getAnschlussDoseFuerModul(ByVal p_ModulName As String) As Controls.AnschlussDosePVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_ModulName Then Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Anschlussdose des Moduls mit der ID.</summary>
+    Public Function RoofControlToPVModulToAnschlussDose(ByVal p_ModulID As Integer) As Controls.AnschlussDosePVModul
+        Dim modul As Controls.PVModul = Me.getPVModulAusListe(p_ModulID)
+        If modul Is Nothing Then Return Nothing
+        Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+    End Function
+
+
+    ''' <summary>
+    ''' Prueft nach dem Einlesen jedes Modul: ein Modul, das ganz auf der freien Dachflaeche liegt,
+    ''' wird wieder bedienbar; ein fehlerhaft liegendes Modul bleibt gesperrt.
+    ''' </summary>
+    Public Sub FehlerhafteModuleEinlesen(ByVal p_KragArm_mm As Decimal, ByVal p_endKlemmenAbstand_mm As Decimal, ByVal p_relevanteDkAusrichtungVertikal As Boolean)
+        Dim freierBereich As Region = Me.GetRegionValid()
+        Dim dachBereich As Region = Me.GetRegionValidReal(0, False)
+        Dim grafik As Graphics = Me.Graphics
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If Me.IsModulOnRoofFreeReal(modul, freierBereich, dachBereich, grafik, False, False) Then
+                modul.ChangeControllable(True)
+            End If
+        Next
+    End Sub
 
 End Class

@@ -99,9 +99,9 @@ Partial Public Class UserRoofComplete
         Set(value As Color)
             m_ColorOutOfRoof = value
             ' The area outside the roof is the drawing panel's own background, so this colour
-            ' is assigned to RoofFrame.BackColor and is not painted by this
+            ' is set on RoofFrame's base BackColor and is not painted by this
             ' control.
-            RoofFrame.BackColor = m_ColorOutOfRoof
+            RoofFrame.setMyBaseBackcolor(m_ColorOutOfRoof)
 
             ' Unlike the other colour setters, this one repaints through the designer instead
             ' of calling Invalidate on this control.

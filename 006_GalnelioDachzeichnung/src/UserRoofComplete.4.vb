@@ -483,8 +483,8 @@ Partial Public Class UserRoofComplete
     Public Property UnverschalteteModulanzahl() As Integer
         Get
             'In die Get() legen, da sonst die Zeichnung komisch ausschaut.
-            If m_UnverschalteteModulanzahl <> Me.DatenZeichnung.UnverschalteteModulanzahl Then
-                m_UnverschalteteModulanzahl = Me.DatenZeichnung.UnverschalteteModulanzahl
+            If m_UnverschalteteModulanzahl <> Me.RoofElemente1.UnverschalteteModulAnzahl Then
+                m_UnverschalteteModulanzahl = Me.RoofElemente1.UnverschalteteModulAnzahl
             End If
 
             Return Me.m_UnverschalteteModulanzahl

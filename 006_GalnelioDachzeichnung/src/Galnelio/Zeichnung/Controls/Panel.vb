@@ -40,6 +40,19 @@ Public Class Panel
         MyBase.BackColor = p_color
     End Sub
 
+    ''' <summary>
+    ''' Makes the protected DoubleBuffered of the control settable by the form that hosts the
+    ''' panel.
+    ''' </summary>
+    Public Shadows Property DoubleBuffered As Boolean
+        Get
+            Return MyBase.DoubleBuffered
+        End Get
+        Set(value As Boolean)
+            MyBase.DoubleBuffered = value
+        End Set
+    End Property
+
     Private Sub Panel_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
         ' TabStop follows Visible, so a hidden panel is skipped by tab navigation and becomes a
         ' tab stop again once shown. Any TabStop set by hand is replaced at the next visibility
