@@ -69,7 +69,7 @@ Partial Public Class RoofElemente
 		' Redoing the string wiring is skipped while one of the two string wiring modes is
 		' active.
 		If parentRoof.istModulbelegungGeaendert Then
-			If getDachmodus <> enumDachModus.Strangverschaltung AndAlso getDachmodus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
+			If DachModus <> enumDachModus.Strangverschaltung AndAlso DachModus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
 				aktualisiereStrangverschaltung()
 			End If
 		End If

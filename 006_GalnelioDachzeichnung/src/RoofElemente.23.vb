@@ -96,12 +96,12 @@ Partial Public Class RoofElemente
                     ' The two deletes have separate Try blocks, so a failure deleting modules
                     ' still lets the selected roof element be deleted.
                     Try
-                        Me.deleteSelectedModule()
+                        Me.DeleteAllSelectedModule()
                     Catch ex As Exception
                         MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                     End Try
                     Try
-                        Me.deleteSelectedRoofElement()
+                        Me.DeleteRoofElement()
                     Catch ex As Exception
                         MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                     End Try

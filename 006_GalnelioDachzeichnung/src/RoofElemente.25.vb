@@ -22,7 +22,7 @@ Partial Public Class RoofElemente
         Dim m_MarkRechteck As RectangleF
         Dim keyCode As IntPtr
 
-        Select Case GetModus()
+        Select Case DachModus
             Case enumDachModus.ModulEbene
                 If Not m_ModulUnterMaus Is Nothing Then
                     m_ModulUnterMaus.MouseUp(e)
@@ -107,7 +107,7 @@ Partial Public Class RoofElemente
                             ' The box is linked to the cable just added by reading it back as the
                             ' active cable.
                             listeSelectiereAnschlussDosen(0).SetKabel(GetAktivesKabel().KabelIndex)
-                        ElseIf GetAktivesKabel() Is Nothing AndAlso GetAnzahlSelektierterAnschlussDosen() = 1 Then
+                        ElseIf GetAktivesKabel() Is Nothing AndAlso getAnzahlMakierterAnschlussDosen() = 1 Then
                             AddKabelWegpunkt()
                             Invalidate()
                         ElseIf Not GetAktivesKabel() Is Nothing Then
@@ -121,7 +121,7 @@ Partial Public Class RoofElemente
 
         ' These two modes handle their own marquee above or use none, so the shared selection step
         ' is skipped for them.
-        If GetModus() <> enumDachModus.GestellsystemEbene AndAlso GetModus() <> enumDachModus.StrangverschaltungVekabelungsEbene Then
+        If DachModus <> enumDachModus.GestellsystemEbene AndAlso DachModus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
             m_MarkRechteck = GetMarkRectangle()
             If Not m_MarkRechteck.IsEmpty Then
                 SelectElementsInMarkRectangle()
@@ -155,7 +155,7 @@ Partial Public Class RoofElemente
         ' with a False.
         RaiseEvent WaitingStatusChanged(True)
 
-        Select Case GetModus()
+        Select Case DachModus
 
             Case enumDachModus.ModulEbene
                 ' Wenn in den Rahmenbedingungen aktiv

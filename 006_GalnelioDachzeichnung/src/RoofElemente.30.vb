@@ -152,7 +152,7 @@ Partial Public Class RoofElemente
             SelectModulfeld(Feld.ID)
 
             Dim feldLinks = New Decimal(ModulfeldX(Feld.ID))
-            Dim feldRechts = New Decimal(ModulfeldBreite(Feld.ID))
+            Dim feldRechts = New Decimal(GetModulfeldBreite_mm(Feld.ID))
 
             ' Equals (X + Breite) / 2, e.g. X = 100 and Breite = 40 give 100 - (100 - 40) / 2
             ' = 70, then rounded to one decimal.

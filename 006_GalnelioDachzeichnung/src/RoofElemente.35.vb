@@ -126,7 +126,7 @@ Partial Public Class RoofElemente
     Public Sub UpdateModulInfo(ByRef p_Modul As PVModul)
         If p_Modul Is Nothing Then
             RaiseEvent SelectedModulChanged(Nothing, EventArgs.Empty, 0)
-        ElseIf Me.getAnzahlSelectedModule() = 1 OrElse Me.getSelectedPvGeneratorEinheiten().Count = 1 Then
+        ElseIf Me.getAnzahlSelectedPVModule() = 1 OrElse Me.getSelectedPvGeneratorEinheiten().Count = 1 Then
             RaiseEvent SelectedModulChanged(p_Modul, EventArgs.Empty, 1)
         ElseIf m_ListePVModule IsNot Nothing AndAlso m_ListePVModule.Count > 0 Then
             For Each modul As PVModul In m_ListePVModule

@@ -44,7 +44,7 @@ Partial Public Class RoofElemente
         If m_ListePVModule IsNot Nothing Then
             ' Deselects only when every module is selected. A partial selection selects all. An
             ' empty list takes the deselect path, which does nothing.
-            If getSelectedModulCount() = m_ListePVModule.Count Then
+            If getAnzahlSelectedPVModule() = m_ListePVModule.Count Then
                 Me.DisableAllModule()
             Else
                 Me.EnableAllModule()
@@ -172,12 +172,12 @@ Partial Public Class RoofElemente
         ' only when none is selected, e.g. 5 modules, none selected, gives an empty list.
         For i = m_ListePVModule.Count - 1 To 0 Step -1
             If m_ListePVModule(i).isActiveModul Then
-                Me.DeleteSelectedModule()
+                Me.DeleteAllSelectedModule()
                 Return
             End If
         Next
 
-        Me.DeleteAllModules()
+        Me.DeleteAllModule()
     End Sub
 
 

@@ -190,7 +190,7 @@ Partial Public Class RoofElemente
         Dim kantenPunkte As Tuple(Of Point, Point)
         For Each modul As PVModul In ListePVModule
             If modul.KantenAbstand > 0 Then
-                kantenPunkte = Kanten_Punkte_nach_Ausrichtung_um_Offset_korrigiert(modul, offsetX, offsetY)
+                kantenPunkte = get_Kanten_Punkte_nach_Ausrichtung_um_Offset_korrigiert(modul, offsetX, offsetY)
                 p_Graphic.DrawLine(kantenPen, kantenPunkte.Item1, kantenPunkte.Item2)
             End If
         Next

@@ -217,7 +217,7 @@ Partial Public Class RoofElemente
 #Region "Event Handler"
 
     Private Sub DeselectDisturbObjectItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-        DeselektiereAlleStoerobjekte()
+        DeselectAllPVDisturbobjects()
     End Sub
 
     Private Sub DeleteAllSelectedDisturbObjekts_Click(ByVal sender As Object, ByVal e As EventArgs)

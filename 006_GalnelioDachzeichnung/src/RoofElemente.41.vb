@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
         End If
 
         Try
-            UpdateDachRegion()
+            UpdateRegion()
         Catch ex As Exception
             ' Errors are shown instead of rethrown, so the waiting sign is still hidden
             ' afterwards.
@@ -163,7 +163,7 @@ Partial Public Class RoofElemente
         End If
 
         Try
-            UpdateDachRegion()
+            UpdateRegion()
             UpdateDachobjektAuswahlControl()
         Catch ex As Exception
             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
@@ -213,7 +213,7 @@ Partial Public Class RoofElemente
 
         ' Only enabling recomputes the roof region; disabling leaves it as it is.
         If m_ListeStoerObjekte.Count > 0 Then
-            UpdateDachRegion()
+            UpdateRegion()
         End If
 
     End Sub

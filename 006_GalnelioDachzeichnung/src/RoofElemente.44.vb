@@ -196,7 +196,7 @@ Partial Public Class RoofElemente
         ' Modules take priority. If any exist, only they are selected and the method returns,
         ' and obstacles are selected only when there are no modules. In paste mode the
         ' selection is cleared and nothing is selected.
-        resetAllSelectedModules()
+        DeselectAllSelectedModule()
 
         If getCheckPasteModeOnly Then
             Exit Sub
@@ -290,7 +290,7 @@ Partial Public Class RoofElemente
         ' Unlike selectiereAlleElementeModuleOderStoerobjekte, this ignores paste mode and
         ' selects modules and obstacles together. It raises one event for each group that is
         ' not empty.
-        resetAllSelectedModules()
+        DeselectAllSelectedModule()
 
         ' Wenn keine Module eingezeichnet sind, braucht das Modul nicht auszuführen und kehrt sofort zurück.
         If Not m_ListePVModule Is Nothing Then

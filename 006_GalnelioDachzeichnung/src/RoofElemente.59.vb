@@ -57,7 +57,7 @@ Partial Public Class RoofElemente
             Case enumDachModus.SeitenAnsicht
                 ' If no side view is possible, nothing is shown and the flag stays unchanged,
                 ' so a later switch does not reset the view.
-                If SeitenansichtMoeglich() Then
+                If getSeitenAnsichtMoeglich() Then
                     parentRoof.SeitenansichtEinblenden()
                     m_SeitenansichtWarAktiv = True
                 End If
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Function istDachzeichnungDachzeichnung() As Boolean
-        Select Case gibModus()
+        Select Case DachModus
             ' The side view counts as a roof drawing, so this and
             ' istDachzeichnungStrangverschaltung never both return True.
             Case enumDachModus.GestellsystemEbene, enumDachModus.ModulEbene, enumDachModus.SeitenAnsicht
@@ -108,7 +108,7 @@ Partial Public Class RoofElemente
     End Function
 
     Public Function istDachzeichnungStrangverschaltung() As Boolean
-        Select Case gibModus()
+        Select Case DachModus
             Case enumDachModus.Strangverschaltung, enumDachModus.StrangverschaltungVekabelungsEbene
                 Return True
             Case Else
@@ -186,7 +186,7 @@ Partial Public Class RoofElemente
         If p_ErzwingeLoeschen _
             OrElse (neuBerechnen AndAlso (m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0)) Then
             ' löscht alle Module
-            DeleteAllModules()
+            DeleteAllModule()
             ' The roof is marked as changed after the modules are deleted.
             SetzeDachGeaendert(True)
         End If

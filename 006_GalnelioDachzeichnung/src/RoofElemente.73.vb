@@ -110,7 +110,7 @@ Partial Public Class RoofElemente
         neuesModul.abstandInMM = abstand
         neuesModul.positionInMM = New Point(CInt(rasterX_mm), CInt(rasterY_mm))
 
-        regionDach = Me.GetRegionDachReal()
+        regionDach = Me.GetRegionValidReal()
         regionGueltig = GetRegionValidReal(0D, False)
         grafik = Me.CreateGraphics()
 

@@ -202,9 +202,9 @@ Partial Public Class RoofElemente
         End Get
         Set(ByVal Value As Single)
             ' The value is converted from centimetres to metres, so 25 is stored as 0.25.
-            ' UPDATEAnzahlKonstruktion then runs so the count follows the new margin.
+            ' UpdateDachkonstruktion then runs so the count follows the new margin.
             parentRoof.DatenZeichnung.RandLinks_m = Value / 100
-            Me.UPDATEAnzahlKonstruktion()
+            Me.UpdateDachkonstruktion()
         End Set
     End Property
     Public Property RandRechts_cm As Single
@@ -214,7 +214,7 @@ Partial Public Class RoofElemente
         End Get
         Set(ByVal Value As Single)
             parentRoof.DatenZeichnung.RandRechts_m = Value / 100
-            UPDATEAnzahlKonstruktion()
+            UpdateDachkonstruktion()
         End Set
     End Property
     Public Property RandOben_cm() As Single
@@ -224,7 +224,7 @@ Partial Public Class RoofElemente
         End Get
         Set(ByVal Value As Single)
             parentRoof.DatenZeichnung.RandOben_m = Value / 100
-            UPDATEAnzahlKonstruktion()
+            UpdateDachkonstruktion()
         End Set
     End Property
     Public Property RandUnten_cm As Single
@@ -234,7 +234,7 @@ Partial Public Class RoofElemente
         End Get
         Set(ByVal Value As Single)
             parentRoof.DatenZeichnung.RandUnten_m = Value / 100
-            UPDATEAnzahlKonstruktion()
+            UpdateDachkonstruktion()
         End Set
     End Property
 

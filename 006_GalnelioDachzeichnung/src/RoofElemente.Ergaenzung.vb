@@ -229,11 +229,7 @@ Partial Public Class RoofElemente
 
     Public Property Dachteil As Object
 
-    Public Sub DeleteAllModules()
-    End Sub
 
-    Public Sub DeleteSelectedModule()
-    End Sub
 
     Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
         Return Nothing
@@ -242,8 +238,6 @@ Partial Public Class RoofElemente
     Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub DeselektiereAlleStoerobjekte()
-    End Sub
 
     Public Sub DrawSelectedRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -363,9 +357,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetModus() As Object
-        Return Nothing
-    End Function
 
     Public Function GetNachbarAnschlussDose(ByVal p1 As Object) As Object
         Return Nothing
@@ -385,9 +376,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetRegionDachReal() As Object
-        Return Nothing
-    End Function
 
     Public Function GetRegionFromModulBody(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
         Return Nothing
@@ -526,9 +514,6 @@ Partial Public Class RoofElemente
     Public Sub KableAnlegenUndVerbinden(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
     End Sub
 
-    Public Function Kanten_Punkte_nach_Ausrichtung_um_Offset_korrigiert(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function KeineModuleVorhanden() As Boolean
         Return False
@@ -625,9 +610,6 @@ Partial Public Class RoofElemente
     Public Sub ModuleLaden()
     End Sub
 
-    Public Function ModulfeldBreite(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function ModulfeldDistanz(ByVal p1 As Object) As Object
         Return Nothing
@@ -660,9 +642,6 @@ Partial Public Class RoofElemente
 
     Public Property MouseDownLocation As PointF
 
-    Public Function MoveCoordinatesystemTo(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub MoveSelectedPVDisturbObjects(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -870,9 +849,6 @@ Partial Public Class RoofElemente
     Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
 
-    Public Function SeitenansichtMoeglich() As Boolean
-        Return False
-    End Function
 
     Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
     End Sub
@@ -1003,14 +979,10 @@ Partial Public Class RoofElemente
     Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub UPDATEAnzahlKonstruktion()
-    End Sub
 
     Public Property Ueberstand_mm As Single
 
 
-    Public Sub UpdateDachRegion()
-    End Sub
 
     Public Sub UpdateDachobjektAuswahlControl()
     End Sub
@@ -1272,8 +1244,6 @@ Partial Public Class RoofElemente
     Public Sub deleteSelectedKabel(ByVal p1 As Object)
     End Sub
 
-    Public Sub deleteSelectedRoofElement()
-    End Sub
 
     Public Sub deleteSelectetModulField()
     End Sub
@@ -1315,9 +1285,6 @@ Partial Public Class RoofElemente
         Return 0
     End Function
 
-    Public Function getAnzahlSelectedModule() As Integer
-        Return 0
-    End Function
 
     Public Function getAufstaenderung(ByVal p1 As Object) As Object
         Return Nothing
@@ -1348,7 +1315,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property getDachmodus As Boolean
 
 
     Public Function getElementUeberID(ByVal p1 As Object) As Object
@@ -1433,9 +1399,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getSelectedModulCount() As Integer
-        Return 0
-    End Function
 
     Public Function getSelectedModuleValidRegion() As Region
         Return Nothing
@@ -1466,9 +1429,6 @@ Partial Public Class RoofElemente
 
     Public Property getYMin As Object
 
-    Public Function gibModus() As Object
-        Return Nothing
-    End Function
 
     Public Function gibScrollContainer() As Object
         Return Nothing
@@ -1680,8 +1640,6 @@ Partial Public Class RoofElemente
     Public Sub res_InstanceCreateModulliste(ByVal p1 As Object)
     End Sub
 
-    Public Sub resetAllSelectedModules()
-    End Sub
 
     Public Sub resetAuswahl()
     End Sub
@@ -1898,9 +1856,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetAnzahlSelektierterAnschlussDosen() As Integer
-        Return 0
-    End Function
 
     Public Function GetDachhakenAtPosition(ByVal p1 As Object) As Object
         Return Nothing
@@ -2011,13 +1966,7 @@ Partial Public Class RoofElemente
 
     Public Property gesperrt As Boolean
 
-    Public Function getDacheckPunkteCM() As Object
-        Return Nothing
-    End Function
 
-    Public Function getModulHoehe() As Object
-        Return Nothing
-    End Function
 
     Public Property hatElemente As Boolean
 
@@ -2043,13 +1992,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function setDacheckPunkteCM(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function setModulHoehe(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
 

@@ -116,23 +116,23 @@ Partial Public Class UserRoofComplete
     End Property
     Public Property Dacheckpunkte_cm() As System.Drawing.PointF()
         Get
-            Return Me.RoofElemente1.getDacheckPunkteCM()
+            Return Me.RoofElemente1.Dacheckpunkte_cm
         End Get
         Set(ByVal value As System.Drawing.PointF())
             If (value IsNot Nothing) Then
                 ' The array is cloned so that later changes to the caller's array do not move the
                 ' roof corners. Nothing is ignored, and the existing points stay.
-                Me.RoofElemente1.setDacheckPunkteCM(CType(value.Clone, System.Drawing.PointF()))
+                Me.RoofElemente1.Dacheckpunkte_cm = CType(value.Clone, System.Drawing.PointF())
             End If
         End Set
     End Property
 
     Public Property ModulHoeheZ_m() As Decimal
         Get
-            Return Me.RoofElemente1.getModulHoehe()
+            Return Me.RoofElemente1.ModulHoeheZ_m
         End Get
         Set(ByVal value As Decimal)
-            Me.RoofElemente1.setModulHoehe(value)
+            Me.RoofElemente1.ModulHoeheZ_m = value
         End Set
     End Property
 
