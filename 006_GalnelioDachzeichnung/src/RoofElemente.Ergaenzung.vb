@@ -15,14 +15,8 @@ Partial Public Class RoofElemente
     Public Sub AddToSelection()
     End Sub
 
-    Public Sub AktualisiereAnzeige()
-    End Sub
 
-    Public Sub AktualisiereModule()
-    End Sub
 
-    Public Sub AktualisiereRegionen()
-    End Sub
 
     Public Sub AktualisiereStatus()
     End Sub
@@ -258,8 +252,6 @@ Partial Public Class RoofElemente
 
     Public Property EbenenGroesse As PictureBox
 
-    Public Sub ElementeAktualisieren()
-    End Sub
 
     Public Property EmpiricalWidth As Single
 
@@ -295,9 +287,6 @@ Partial Public Class RoofElemente
     Public Property FrameAbstandUnten_cm As Single
 
 
-    Public Function FromDisplayToPhysical(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property GapSize As Single
 
@@ -353,9 +342,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetMarkRectangle() As RectangleF
-        Return Nothing
-    End Function
 
 
     Public Function GetNachbarAnschlussDose(ByVal p1 As Object) As Object
@@ -372,9 +358,6 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Function GetRectangleFSichtbarerBereich() As RectangleF
-        Return Nothing
-    End Function
 
 
     Public Function GetRegionFromModulBody(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
@@ -390,9 +373,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetSelectedRoofpoint() As Object
-        Return Nothing
-    End Function
 
     Public Function GetSperrRegion() As Region
         Return Nothing
@@ -412,9 +392,6 @@ Partial Public Class RoofElemente
 
     Public Property GrundMoniereung As Object
 
-    Public Function HasModulOn(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Sub HidePVModulForm()
     End Sub
@@ -430,8 +407,6 @@ Partial Public Class RoofElemente
     Public Sub HorizontAktualisieren(ByVal p1 As Object)
     End Sub
 
-    Public Sub InvalidateRectangle(ByVal p1 As Object)
-    End Sub
 
     Public Function IsClosedContourValid(ByVal p1 As Object) As Boolean
         Return False
@@ -498,8 +473,6 @@ Partial Public Class RoofElemente
 
     Public Property KabelBreite As Single
 
-    Public Sub KabelDarstellungAktualisieren()
-    End Sub
 
     Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -658,8 +631,6 @@ Partial Public Class RoofElemente
     Public Sub NeuNummerierenModule()
     End Sub
 
-    Public Sub Neuzeichnen()
-    End Sub
 
     Public Sub NotifyLanguageChanged()
     End Sub
@@ -689,9 +660,6 @@ Partial Public Class RoofElemente
 
     Public Property PictureBoxSchatten As PictureBox
 
-    Public Function PixelToMM(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property PlacementNeighbourMeasure As Object
 
@@ -739,8 +707,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub RedrawAll()
-    End Sub
 
     Public Property ReferenzModul As Object
 
@@ -765,8 +731,6 @@ Partial Public Class RoofElemente
     Public Sub Removeconnection(ByVal p1 As Object)
     End Sub
 
-    Public Sub ResetMarkRectangle()
-    End Sub
 
     Public Sub ResetObjekteUnterMaus()
     End Sub
@@ -816,8 +780,6 @@ Partial Public Class RoofElemente
     Public Sub RoofpointInfoAktualisieren(ByVal p1 As Object)
     End Sub
 
-    Public Sub RoofpointsAktualisieren()
-    End Sub
 
     Public Property RoofpointsSet As Boolean
 
@@ -1002,8 +964,6 @@ Partial Public Class RoofElemente
     Public Sub UpdatePunkt2Punkt()
     End Sub
 
-    Public Sub UpdateScreen(ByVal p1 As Object)
-    End Sub
 
     Public Sub UpdateSelectionStatus()
     End Sub
@@ -1020,8 +980,6 @@ Partial Public Class RoofElemente
     Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub UpdateZeichnung()
-    End Sub
 
     Public Sub VerbindungDirektErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -1097,8 +1055,6 @@ Partial Public Class RoofElemente
     Public Sub ZeichneModulansicht()
     End Sub
 
-    Public Sub ZeichneModuleUndKabelNeu()
-    End Sub
 
     Public Sub ZeichneStraenge()
     End Sub
@@ -1109,8 +1065,6 @@ Partial Public Class RoofElemente
     Public Sub ZeichneWechselrichter()
     End Sub
 
-    Public Sub ZeichnungAktualisieren()
-    End Sub
 
     Public Function Zeichnung_XML_updateTabelleVonZFADateiMitFaktuellemCode(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
         Return Nothing
@@ -1143,11 +1097,7 @@ Partial Public Class RoofElemente
     Public Sub aktualisiereDachModus(ByVal p1 As Object)
     End Sub
 
-    Public Sub aktualisiereKabelAnzeige()
-    End Sub
 
-    Public Sub aktualisiereModulAnzeige()
-    End Sub
 
     Public Sub aktualisierePowerFormular()
     End Sub
@@ -1167,8 +1117,6 @@ Partial Public Class RoofElemente
 
     Public Property anzahlSelektierteModule As Integer
 
-    Public Sub auswahlAufheben()
-    End Sub
 
     Public Sub berechneZusammengefassteModulfelder()
     End Sub
@@ -1230,8 +1178,6 @@ Partial Public Class RoofElemente
 
     Public Property dachZeichnung As Object
 
-    Public Sub deSelectAnschlussDosenUndKabel()
-    End Sub
 
     Public Property decAnschlussDoseAbstandDurchmesser As Single
 
@@ -1311,9 +1257,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getDachmodulIstHochkant(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
 
@@ -1480,9 +1423,6 @@ Partial Public Class RoofElemente
 
     Public Property istHintergrundbildGeladen As Boolean
 
-    Public Function istHochformat(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function istModulAnschlussGleicheSeite(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         Return False
@@ -1618,11 +1558,7 @@ Partial Public Class RoofElemente
 
     Public Property raster As Object
 
-    Public Sub redrawSelection()
-    End Sub
 
-    Public Sub refreshModule()
-    End Sub
 
     Public Sub removeDisturbObjekt(ByVal p1 As Object)
     End Sub
@@ -1680,8 +1616,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub setModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub setPVModulActive(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1701,8 +1635,6 @@ Partial Public Class RoofElemente
     Public Sub setzeMarkierung(ByVal p1 As Object)
     End Sub
 
-    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1735,14 +1667,10 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub zeichneModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub zeichneStrangverschaltungNeu(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub zoomen(ByVal p1 As Object)
-    End Sub
 
 
     ''' <summary>Abstand der Kabel zueinander und zur Anschlussdose.</summary>
@@ -1852,42 +1780,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetAnschlussDoseAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
-    Public Function GetDachhakenAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachkonstruktionAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachobjektAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachpunktAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function GetKabelOffsetPixel() As Object
         Return Nothing
     End Function
 
-    Public Function GetKabelPointAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetModulAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetSchieneAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property HasFirst As Boolean
 
@@ -1935,8 +1839,6 @@ Partial Public Class RoofElemente
     Public Sub SelectStrangElements()
     End Sub
 
-    Public Sub SetElementUnterMaus(ByVal p1 As Object)
-    End Sub
 
     Public Property ShowModulRaster As Boolean
 
@@ -2314,6 +2216,207 @@ Partial Public Class RoofElemente
                 modul.ChangeControllable(True)
             End If
         Next
+    End Sub
+
+
+    ''' <summary>Sichtbarer Teil der Zeichenflaeche in Pixel, in Koordinaten dieser Flaeche.</summary>
+    Public Function GetRectangleFSichtbarerBereich() As RectangleF
+        Dim sichtbar As New RectangleF(0, 0, Me.Width, Me.Height)
+        If Me.Parent IsNot Nothing Then
+            sichtbar.Intersect(New RectangleF(-Me.Left, -Me.Top, Me.Parent.ClientSize.Width, Me.Parent.ClientSize.Height))
+        End If
+        Return sichtbar
+    End Function
+
+    Public Function GetMarkRectangle() As RectangleF
+        Return m_MarkRectAngleF
+    End Function
+
+    Public Sub ResetMarkRectangle()
+        m_MarkRectAngleF = RectangleF.Empty
+    End Sub
+
+    Public Function GetSelectedRoofpoint() As Integer
+        Return m_SelectedRoofpointID
+    End Function
+
+    Public Sub deSelectAnschlussDosenUndKabel()
+        Me.deselectAnschlussdosen()
+        Me.deselectKabel()
+    End Sub
+
+    ''' <summary>Hebt die Auswahl von Modulen, Anschlussdosen und Kabeln auf.</summary>
+    Public Sub auswahlAufheben()
+        Me.DeselectAllSelectedModule()
+        Me.deSelectAnschlussDosenUndKabel()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel der Zeichnung in mm: 150 px bei Versatz 50 und Massstab 2 px/cm sind 500 mm.</summary>
+    Public Function PixelToMM(ByVal p_Pixel As Single, ByVal p_Versatz As Single) As Single
+        Return (p_Pixel - p_Versatz) / Me.ScaleFactor * 10
+    End Function
+
+    ''' <summary>Bildschirmpunkt der Zeichnung in mm auf dem Dach.</summary>
+    Public Function FromDisplayToPhysical(ByVal p_Punkt As PointF) As PointF
+        Return New PointF(Me.PixelToMM(p_Punkt.X, m_OffsetXTemp_cm), Me.PixelToMM(p_Punkt.Y, m_OffsetYTemp_cm))
+    End Function
+
+    ''' <summary>True, wenn ein Modul die Flaeche (in mm) ueberdeckt.</summary>
+    Public Function HasModulOn(ByVal p_Rechteck_mm As Rectangle) As Boolean
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If New Rectangle(modul.PositionInMM, Size.Round(modul.sizeInMM)).IntersectsWith(p_Rechteck_mm) Then Return True
+        Next
+        Return False
+    End Function
+
+    Public Sub setModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+    End Sub
+
+    ''' <summary>Setzt die Auswahl des Moduls und zeichnet sein Bild neu.</summary>
+    Public Sub zeichneModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+        p_Modul.updateImage()
+    End Sub
+
+    Public Function getDachmodulIstHochkant(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Function istHochformat(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p_Eintrag As MenuItem, ByVal p_Sichtbar As Boolean)
+        p_Eintrag.Visible = p_Sichtbar
+    End Sub
+
+    ''' <summary>Zeichnet den Bereich neu; ein leerer Bereich zeichnet die ganze Flaeche neu.</summary>
+    Public Sub InvalidateRectangle(ByVal p_Bereich As RectangleF)
+        If p_Bereich.IsEmpty Then
+            Me.Invalidate()
+        Else
+            Me.Invalidate(Rectangle.Round(p_Bereich))
+        End If
+    End Sub
+
+    ''' <summary>Aendert den Massstab um den Faktor: 1 / ScaleFactor stellt 1:1 her.</summary>
+    Public Sub zoomen(ByVal p_Faktor As Single)
+        Me.SetScale(Me.ScaleFactor * p_Faktor)
+    End Sub
+
+    ''' <summary>Das oberste sichtbare Element der Liste, dessen Flaeche den Punkt (Pixel) enthaelt.</summary>
+    Private Shared Function ElementAnPosition(Of T As Controls.Item)(ByVal p_Liste As IEnumerable(Of T), ByVal p_Position As Point) As T
+        If p_Liste Is Nothing Then Return Nothing
+        For Each element As T In p_Liste.Reverse()
+            If element.Visible AndAlso New Rectangle(element.Left, element.Top, element.Width, element.Height).Contains(p_Position) Then Return element
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetModulAtPosition(ByVal p_Position As Point) As Controls.PVModul
+        Return ElementAnPosition(Me.ListePVModule, p_Position)
+    End Function
+
+    Public Function GetDachobjektAtPosition(ByVal p_Position As Point) As Controls.Dachobjekt
+        Return ElementAnPosition(Me.ListeStoerObjekte, p_Position)
+    End Function
+
+    Public Function GetDachkonstruktionAtPosition(ByVal p_Position As Point) As Controls.Dachkonstruktion
+        Return ElementAnPosition(Me.ListeDachkonstruktion, p_Position)
+    End Function
+
+    Public Function GetDachhakenAtPosition(ByVal p_Position As Point) As Controls.RafterPoint
+        Return ElementAnPosition(Me.RafterPoints, p_Position)
+    End Function
+
+    Public Function GetDachpunktAtPosition(ByVal p_Position As Point) As Controls.Roofpoint
+        Return ElementAnPosition(Me.RoofpointsControls, p_Position)
+    End Function
+
+    Public Function GetSchieneAtPosition(ByVal p_Position As Point) As Controls.Rail
+        Return ElementAnPosition(Me.ListeSchienen, p_Position)
+    End Function
+
+    Public Function GetAnschlussDoseAtPosition(ByVal p_Position As Point) As Controls.AnschlussDosePVModul
+        Return ElementAnPosition(Me.listeAnschlussDosenPVModul, p_Position)
+    End Function
+
+    Public Function GetKabelPointAtPosition(ByVal p_Position As Point) As Controls.Kabel
+        Return ElementAnPosition(Me.listeKabel, p_Position)
+    End Function
+
+    Private m_ElementUnterMaus As Controls.Item
+
+    ''' <summary>Merkt sich das Element unter der Maus und zeigt mit dem Mauszeiger, ob eines darunter liegt.</summary>
+    Public Sub SetElementUnterMaus(ByVal p_Element As Controls.Item)
+        m_ElementUnterMaus = p_Element
+        Me.Cursor = If(p_Element Is Nothing, Cursors.Default, Cursors.Hand)
+    End Sub
+
+    Public Sub UpdateScreen(ByVal p_Dach As UserRoofComplete)
+        Me.Refresh()
+    End Sub
+
+    Public Sub AktualisiereRegionen()
+        Me.UpdateRegion()
+    End Sub
+
+    Public Sub AktualisiereAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub AktualisiereModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub KabelDarstellungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub Neuzeichnen()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub RedrawAll()
+        Me.Refresh()
+    End Sub
+
+    Public Sub RoofpointsAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateZeichnung()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichnungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichneModuleUndKabelNeu()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereKabelAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereModulAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub refreshModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub redrawSelection()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ElementeAktualisieren()
+        Me.Invalidate()
     End Sub
 
 End Class

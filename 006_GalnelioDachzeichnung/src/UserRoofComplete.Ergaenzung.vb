@@ -359,8 +359,6 @@ Partial Public Class UserRoofComplete
 
     Public Property zoomStandart As Single
 
-    Public Sub zoomen(ByVal p1 As Object)
-    End Sub
 
 
     Private Shared Sub LogError(ByVal p_Text As String)
@@ -434,5 +432,10 @@ Partial Public Class UserRoofComplete
     End Class
 
     Public Property Einstellungen As New DarstellungsEinstellungen()
+
+
+    Public Sub zoomen(ByVal p_Faktor As Single)
+        Me.RoofElemente1.zoomen(p_Faktor)
+    End Sub
 
 End Class
