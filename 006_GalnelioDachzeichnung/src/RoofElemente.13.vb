@@ -162,7 +162,7 @@ Partial Public Class RoofElemente
 
                 ' Modules sharing inverter and string number end up in one list, in the order of
                 ' the stored list.
-                s = GetStrangKey(pvModule.InvNr, pvModule.StringNr)
+                s = getKeyForSortDicVerteilungStrangverschaltung(pvModule.InvNr, pvModule.StringNr)
 
                 ' The first module of a string creates its list. Later ones are appended.
                 If Not sortDicVerteilungStrangverschaltung.ContainsKey(s) Then

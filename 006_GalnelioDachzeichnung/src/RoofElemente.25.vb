@@ -125,7 +125,7 @@ Partial Public Class RoofElemente
             m_MarkRechteck = GetMarkRectangle()
             If Not m_MarkRechteck.IsEmpty Then
                 SelectElementsInMarkRectangle()
-                If Not IsSelectionLocked() Then
+                If Not gesperrt Then
                     ' Linke Strg-Taste gedrückt?
                     keyCode = New IntPtr(162)
                     ' GetAsyncKeyState returns non-zero while the key is held.

@@ -63,7 +63,7 @@ Partial Public Class RoofElemente
 
         Me.BeginUpdate()
 
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return False
         End If
 
@@ -162,7 +162,7 @@ Partial Public Class RoofElemente
     ''' Löscht die selektierten Module bzw. alle vorhandenen Module
     ''' </summary>
     Public Sub DeleteSelectedModulOrAllModul()
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
 

@@ -246,7 +246,7 @@ Partial Public Class RoofElemente
         Dim intIndex As Integer
 
         ' A locked drawing deletes nothing.
-        If IsLocked() Then
+        If gesperrt Then
             Return
         End If
 

@@ -51,7 +51,7 @@ Partial Public Class RoofElemente
         Dim dy_cm As Single
         Dim scaleFactor As Single
 
-        If Me.IsLocked Then
+        If Me.gesperrt Then
             Return
         End If
 

@@ -16,7 +16,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
         Dim positionOnRoofXY As PointF
 
         ' A locked drawing ignores the move request completely.
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
 

@@ -88,7 +88,7 @@ Partial Public Class RoofElemente
         Dim spalteRechteckInnen As RectangleF
 
         Me.VorbereitenModulplatzierung()
-        If Me.IstGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
         ' These returns happen before the waiting status is raised, so no reset of it is needed.

@@ -121,12 +121,12 @@ Partial Public Class RoofElemente
             objAnschlussDose1 = RoofControlToPVModulToAnschlussDose(liste_pvModule(index).ID)
             objAnschlussDose2 = RoofControlToPVModulToAnschlussDose(liste_pvModule(index + 1).ID)
 
-            ' Portrait modules are linked with KableAnlegenUndVerbinden, landscape ones with
-            ' CreateKabelverbindung.
+            ' Portrait modules are linked with kabelAuslegungsVarianteEinzelModuelHochkant, landscape
+            ' ones with KabelAuslegungsVarianteEinzelModuleQuerkant.
             If p_ModuleHochkant Then
-                Me.KableAnlegenUndVerbinden(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
+                Me.kabelAuslegungsVarianteEinzelModuelHochkant(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
             Else
-                Me.CreateKabelverbindung(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
+                Me.KabelAuslegungsVarianteEinzelModuleQuerkant(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
             End If
         Next
 
@@ -172,9 +172,9 @@ Partial Public Class RoofElemente
 
         ' The first module's orientation decides the cable style for both.
         If Me.istModulHochkant(pvModul1) Then
-            Me.KableAnlegenUndVerbinden(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            Me.kabelAuslegungsVarianteEinzelModuelHochkant(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
-            Me.CreateKabelverbindung(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            Me.KabelAuslegungsVarianteEinzelModuleQuerkant(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
         End If
     End Sub
 

@@ -60,11 +60,11 @@ Partial Public Class RoofElemente
 			ElseIf _AnschlussDoseModul1.Location.X <= _AnschlussDosModul2.Location.X Then
 				' Same row with box 1 left of or level with box 2 gives a straight horizontal
 				' cable, whatever the strings.
-				Me.VerbindungWaagerechtErzeugen(_AnschlussDoseModul1, _AnschlussDosModul2, _kabelAnlegeArt)
+				Me.VerbindungZwischenMinusUndPlusPolErzeugenWaagrechteDarstellungBeiVonLinksNachRechts(_AnschlussDoseModul1, _AnschlussDosModul2, _kabelAnlegeArt)
 			ElseIf Me.istModulAnschlussGleicherStrang(p_AnschlussDoseModul1, p_AnschlussDoseModul2) Then
 				' Box 1 lies right of box 2. The same string gets a direct cable, and
 				' different strings get a mirrored L.
-				Me.VerbindungDirektErzeugen(_AnschlussDoseModul1, _AnschlussDosModul2, _kabelAnlegeArt)
+				Me.VerbindungZwischenMinusUndPlusPolAlsGeradeLinieErzeugen(_AnschlussDoseModul1, _AnschlussDosModul2, _kabelAnlegeArt)
 			Else
 				Me.VerbindungGespiegeltesLErzeugen(_AnschlussDoseModul1, _AnschlussDosModul2, _kabelAnlegeArt)
 			End If
@@ -85,7 +85,7 @@ Partial Public Class RoofElemente
 						' Minus lies right of plus. The gap differs from one module width by
 						' at most 300 either way: 2000 apart with a width sum of 1700 gives
 						' 300, which is not above 300.
-						Me.VerbindungDirektErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
+						Me.VerbindungZwischenMinusUndPlusPolAlsGeradeLinieErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
 					Else
 						Me.VerbindungGespiegeltesLErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
 					End If
@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
 					Else
 						' Minus lies left of plus within the same tolerance, so the cable is
 						' horizontal regardless of string.
-						Me.VerbindungWaagerechtErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
+						Me.VerbindungZwischenMinusUndPlusPolErzeugenWaagrechteDarstellungBeiVonLinksNachRechts(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
 					End If
 				End If
 			ElseIf _einspeiseAnschlussMinus.Location.X <> _einspeiseAnschlussPlus.Location.X Then
@@ -226,7 +226,7 @@ Partial Public Class RoofElemente
 			ElseIf _AnschlussDoseModul1.Location.Y <= _AnschlussDoseModul2.Location.Y Then
 				' Box 1 has the smaller Y in the same column, because equal Y was already
 				' handled above.
-				Me.VerbindungWaagerechtErzeugen(_AnschlussDoseModul1, _AnschlussDoseModul2, _kabelAnlegeArt)
+				Me.VerbindungZwischenMinusUndPlusPolErzeugenWaagrechteDarstellungBeiVonLinksNachRechts(_AnschlussDoseModul1, _AnschlussDoseModul2, _kabelAnlegeArt)
 			ElseIf Me.istModulAnschlussGleicheSeite(p_AnschlussDoseModul1, p_AnschlussDoseModul2) Then
 				' Box 1 lies below box 2. The same side gets an L, and opposite sides get a
 				' cross cable.
@@ -258,7 +258,7 @@ Partial Public Class RoofElemente
 				If p_AnschlussDoseModul1.Location.Y < p_AnschlussDoseModul2.Location.Y Then
 					' A smaller Y on box 1 runs the cable upward, before the leftmost-column
 					' test.
-					Me.VerbindungNachObenErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
+					Me.VerbindungZwischenMinusUndPlusPolAlsBogenObenrumErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)
 				ElseIf getModulMitKleinstemXWertAusListe(_punktLinieList).Location.X = p_ModulAnschlussDose1.Location.X Then
 					''Verbinden mit dem L-Kabel
 					Me.VerbindungLErzeugen(_einspeiseAnschlussMinus, _einspeiseAnschlussPlus, _kabelAnlegeArt)

@@ -152,13 +152,7 @@ Partial Public Class RoofElemente
 
     Public Property CheckForVerschattung As Boolean
 
-    Public Function CheckRoofPoints(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function CheckRoofSurface(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
 
     Public Sub CleanupRoofModuleAfterStatikBerechnung()
@@ -167,8 +161,6 @@ Partial Public Class RoofElemente
     Public Sub ClearModulSelection()
     End Sub
 
-    Public Sub ClearRoofShape()
-    End Sub
 
     Public Sub ClearRoof()
     End Sub
@@ -177,8 +169,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub CreateKabelverbindung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
-    End Sub
 
     Public Function CutMakierterModulToClipBoard() As Object
         Return Nothing
@@ -211,8 +201,6 @@ Partial Public Class RoofElemente
 
     Public Property Dachflaeche As Object
 
-    Public Sub DachkonstruktionUnselectAll()
-    End Sub
 
     Public Sub DachkonstruktionenAktualisieren(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -298,9 +286,6 @@ Partial Public Class RoofElemente
 
     Public Property GestellObjekt As Object
 
-    Public Function GetAbstand_mm(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function GetArrayDachPositionInPixelLeftBottomIsZeroOnModulfield() As Object
@@ -311,9 +296,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetDachPfad() As Drawing2D.GraphicsPath
-        Return Nothing
-    End Function
 
 
     Public Function GetDachausschnitte(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
@@ -330,9 +312,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetInvertRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Function GetKabel(ByVal p1 As Object) As Object
         Return Nothing
@@ -369,22 +348,13 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Function GetSchattenFarbe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function GetSperrRegion() As Region
         Return Nothing
     End Function
 
-    Public Function GetStrangKey(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetTransformationsMatrix() As Object
-        Return Nothing
-    End Function
 
     Public Property GetUnvalidRegionReal As Object
 
@@ -408,15 +378,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Function IsClosedContourValid(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property IsLoaded As Boolean
 
-    Public Function IsLocked() As Boolean
-        Return False
-    End Function
 
     Public Property IsLoeschModus As Boolean
 
@@ -427,13 +391,7 @@ Partial Public Class RoofElemente
 
     Public Property IsReplacingPVModulEinheitenInStrangverschaltung As Boolean
 
-    Public Function IsRoofPointShiftPossible(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsSelectionLocked() As Boolean
-        Return False
-    End Function
 
     Public Property IsTauschModus As Boolean
 
@@ -449,9 +407,6 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function IstDieseCoordinateInPolygon(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function IstDirekteVerbindungMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         Return False
@@ -459,7 +414,6 @@ Partial Public Class RoofElemente
 
     Public Property IstFesteFarbskala As Boolean
 
-    Public Property IstGesperrt As Boolean
 
     Public Property IstKontextMenuGeteilt As Boolean
 
@@ -484,13 +438,8 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub KableAnlegenUndVerbinden(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
-    End Sub
 
 
-    Public Function KeineModuleVorhanden() As Boolean
-        Return False
-    End Function
 
     Public Property KontaktverbindungRect As RectangleF
 
@@ -508,8 +457,6 @@ Partial Public Class RoofElemente
     Public Sub LoescheDachnachberechung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub LoescheModule()
-    End Sub
 
     Public Sub LoescheSelektierteStoerobjekte()
     End Sub
@@ -584,13 +531,7 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Function ModulfeldDistanz(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function ModulfeldGleichModulgroesse(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
     ''' <summary>Anzahl der anderen Modulfelder, deren Flaeche das Modulfeld mit der ID schneidet.</summary>
     Public Function ModulfeldSchnittpunkte(ByVal p_ModulfeldID As Integer) As Integer
@@ -649,8 +590,6 @@ Partial Public Class RoofElemente
 
     Public Property Origin_Y As Object
 
-    Public Sub PVmodulUnselectAll()
-    End Sub
 
 
 
@@ -725,15 +664,11 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub RemoveRoofPoint(ByVal p1 As Object)
-    End Sub
 
     Public Sub Removeconnection(ByVal p1 As Object)
     End Sub
 
 
-    Public Sub ResetObjekteUnterMaus()
-    End Sub
 
     Public Sub ResetSelection(Optional ByVal p1 As Object = Nothing)
     End Sub
@@ -746,9 +681,6 @@ Partial Public Class RoofElemente
 
     Public Property ResizingFactor As Single
 
-    Public Function RoofAufgewaehlt() As Boolean
-        Return False
-    End Function
 
     Public Sub RoofAusblendungLoeschen()
     End Sub
@@ -769,8 +701,6 @@ Partial Public Class RoofElemente
 
     Public Property RoofPointPositionRel As Object
 
-    Public Sub RoofPointUnselectAll()
-    End Sub
 
 
     Public Property RoofShape As Control
@@ -815,8 +745,6 @@ Partial Public Class RoofElemente
     Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub SelectElementsInMarkRectangle()
-    End Sub
 
     Public Property SelectedDachobjektIndex As Integer
 
@@ -838,8 +766,6 @@ Partial Public Class RoofElemente
     Public Sub SetCenteredModules()
     End Sub
 
-    Public Sub SetDisturbObjectSelected(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Function SetKontactverbindingendpunkt(ByVal p1 As Object) As Object
         Return Nothing
@@ -848,11 +774,7 @@ Partial Public Class RoofElemente
     Public Sub SetRoofValid(ByVal p1 As Object)
     End Sub
 
-    Public Sub SetRoofpointLocation(ByVal p1 As Object)
-    End Sub
 
-    Public Sub SetRoofpoints(ByVal p1 As Object)
-    End Sub
 
 
     Public Sub SetSchienen(ByVal p1 As Object)
@@ -877,8 +799,6 @@ Partial Public Class RoofElemente
     Public Sub ShowRoofpointShift(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub ShowUnselectedDisturbObject(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Property ShowVerschiebungsInfo As Boolean
 
@@ -952,8 +872,6 @@ Partial Public Class RoofElemente
     Public Sub UpdateModulAnzahl()
     End Sub
 
-    Public Sub UpdateModulAuswahl()
-    End Sub
 
     Public Sub UpdateModulListe()
     End Sub
@@ -965,8 +883,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub UpdateSelectionStatus()
-    End Sub
 
     Public Sub UpdateStatikEingaben()
     End Sub
@@ -981,8 +897,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub VerbindungDirektErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -999,8 +913,6 @@ Partial Public Class RoofElemente
     Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
     End Sub
 
-    Public Sub VerbindungNachObenErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -1008,8 +920,6 @@ Partial Public Class RoofElemente
     Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
     End Sub
 
-    Public Sub VerbindungWaagerechtErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -2418,5 +2328,188 @@ Partial Public Class RoofElemente
     Public Sub ElementeAktualisieren()
         Me.Invalidate()
     End Sub
+
+
+    ''' <summary>Zeigt oder verbirgt die Dachpunkte.</summary>
+    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Visible = p_Sichtbar
+        Next
+        Me.RoofpointsSet = p_Sichtbar
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ClearRoofShape()
+        If Me.RoofShape IsNot Nothing Then Me.RoofShape.Region = Nothing
+    End Sub
+
+    ''' <summary>True, wenn die Punkte ein geschlossenes Vieleck bilden, dessen Kanten sich nicht kreuzen.</summary>
+    Public Function IsClosedContourValid(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim n As Integer = p_Punkte.Length
+        For k As Integer = 0 To n - 1
+            Dim a1 As PointF = p_Punkte(k)
+            Dim a2 As PointF = p_Punkte((k + 1) Mod n)
+            For v As Integer = k + 1 To n - 1
+                Dim b1 As PointF = p_Punkte(v)
+                Dim b2 As PointF = p_Punkte((v + 1) Mod n)
+                If Me.isIntersect(a1.X, a1.Y, a2.X, a2.Y, b1.X, b1.Y, b2.X, b2.Y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    Public Function IsRoofPointShiftPossible(ByVal p_Punkte As PointF()) As Boolean
+        Return Me.IsClosedContourValid(p_Punkte)
+    End Function
+
+    ''' <summary>True bei mindestens drei Punkten, von denen keine zwei aufeinanderfolgenden gleich sind.</summary>
+    Public Function CheckRoofPoints(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        For i As Integer = 0 To p_Punkte.Length - 1
+            If p_Punkte(i) = p_Punkte((i + 1) Mod p_Punkte.Length) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>True, wenn das Vieleck eine Flaeche hat (Gausssche Flaechenformel ungleich 0).</summary>
+    Public Function CheckRoofSurface(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim flaeche As Double = 0
+        For i As Integer = 0 To p_Punkte.Length - 1
+            Dim j As Integer = (i + 1) Mod p_Punkte.Length
+            flaeche += CDbl(p_Punkte(i).X) * p_Punkte(j).Y - CDbl(p_Punkte(j).X) * p_Punkte(i).Y
+        Next
+        Return System.Math.Abs(flaeche) / 2 > 0
+    End Function
+
+    Public Function IstDieseCoordinateInPolygon(ByVal p_Punkt As PointF) As Boolean
+        Return m_RoofRegion IsNot Nothing AndAlso m_RoofRegion.IsVisible(p_Punkt)
+    End Function
+
+    ''' <summary>Umriss des Daches aus den Dachpunkten.</summary>
+    Public Function GetDachPfad() As Drawing2D.GraphicsPath
+        Dim pfad As New Drawing2D.GraphicsPath()
+        If m_Points IsNot Nothing AndAlso m_Points.Length >= 3 Then pfad.AddPolygon(m_Points)
+        Return pfad
+    End Function
+
+    ''' <summary>Die Zeichenflaeche ohne die Region.</summary>
+    Public Function GetInvertRegion(ByVal p_Region As Region) As Region
+        Dim umkehrung As New Region(Me.ClientRectangle)
+        umkehrung.Exclude(p_Region)
+        Return umkehrung
+    End Function
+
+    ''' <summary>Von cm auf dem Dach in Pixel der Zeichnung: Massstab und Versatz.</summary>
+    Public Function GetTransformationsMatrix() As Drawing2D.Matrix
+        Return New Drawing2D.Matrix(Me.ScaleFactor, 0, 0, Me.ScaleFactor, m_OffsetXTemp_cm, m_OffsetYTemp_cm)
+    End Function
+
+    ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>
+    Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
+        Dim anteil As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min), 0.0F)
+        anteil = System.Math.Max(0.0F, System.Math.Min(1.0F, anteil))
+        Dim grau As Integer = CInt(64 + anteil * 128)
+        Return Color.FromArgb(128, grau, grau, grau)
+    End Function
+
+    Public Function KeineModuleVorhanden() As Boolean
+        Return m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0
+    End Function
+
+    Public Sub LoescheModule()
+        Me.DeleteAllModule()
+    End Sub
+
+    Public Sub PVmodulUnselectAll()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub RoofPointUnselectAll()
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Selected = False
+        Next
+    End Sub
+
+    Public Sub DachkonstruktionUnselectAll()
+        For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
+            dk.Selected = False
+        Next
+    End Sub
+
+    ''' <summary>Setzt den ausgewaehlten Dachpunkt an die Position (Pixel).</summary>
+    Public Sub SetRoofpointLocation(ByVal p_Position As PointF)
+        If m_SelectedRoofpointID >= 0 AndAlso m_SelectedRoofpointID < Me.RoofpointsControls.Count Then
+            Me.RoofpointsControls(m_SelectedRoofpointID).Location = Point.Round(p_Position)
+        End If
+    End Sub
+
+    ''' <summary>Entfernt den Dachpunkt mit dem Index aus dem Umriss.</summary>
+    Public Sub RemoveRoofPoint(ByVal p_Index As Integer)
+        If m_Points Is Nothing OrElse p_Index < 0 OrElse p_Index >= m_Points.Length Then Exit Sub
+        Dim punkte As New List(Of PointF)(m_Points)
+        punkte.RemoveAt(p_Index)
+        Me.Dacheckpunkte_cm = punkte.ToArray()
+    End Sub
+
+    Public Function RoofAufgewaehlt() As Boolean
+        Return Me.RoofpointSelected
+    End Function
+
+    Public Sub SetDisturbObjectSelected(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+    End Sub
+
+    Public Sub ShowUnselectedDisturbObject(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt die Module aus, deren Flaeche das Markierungsrechteck beruehrt.</summary>
+    Public Sub SelectElementsInMarkRectangle()
+        If m_MarkRectAngleF.IsEmpty Then Exit Sub
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If m_MarkRectAngleF.IntersectsWith(New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height)) Then
+                modul.Selektiert = True
+            End If
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateSelectionStatus()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateModulAuswahl()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ResetObjekteUnterMaus()
+        m_DachkonstruktionUnterMaus = Nothing
+        m_DachobjektUnterMaus = Nothing
+        m_ModulUnterMaus = Nothing
+        m_DachhakenUnterMaus = Nothing
+        m_DachpunktUnterMaus = Nothing
+        m_SchienenUnterMaus = Nothing
+        m_SparrenUnterMaus = Nothing
+        m_PfettenUnterMaus = Nothing
+        m_AnschlussDoseUnterMaus = Nothing
+        m_KabelUnterMaus = Nothing
+        Me.SetElementUnterMaus(Nothing)
+    End Sub
+
+    Public Function ModulfeldGleichModulgroesse(ByVal p_Groesse1 As SizeF, ByVal p_Groesse2 As SizeF) As Boolean
+        Return p_Groesse1 = p_Groesse2
+    End Function
+
+    ''' <summary>Abstand des Moduls zu seinen Nachbarn im Feld (mm).</summary>
+    Public Function ModulfeldDistanz(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
+
+    Public Function GetAbstand_mm(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
 
 End Class
