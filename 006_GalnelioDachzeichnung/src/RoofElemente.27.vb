@@ -74,7 +74,7 @@ Partial Public Class RoofElemente
         ' Otherwise only the position event is raised.
         If Not p_DachNeuInitialisierten Then Exit Sub
 
-        parentRoof.Dachinformation = Me.SichererAbruf(parentRoof.tempDach, False, True)
+        parentRoof.Dachinformation = Me.toDatenDachzeichnung(parentRoof.tempDach, False, True)
         parentRoof.AktualisiereDach(parentRoof.tempDach)
         Me.ZeichneDach(parentRoof.tempDach)
 

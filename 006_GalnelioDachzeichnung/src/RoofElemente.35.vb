@@ -221,7 +221,7 @@ Partial Public Class RoofElemente
         ' fails, the undo step stays saved.
         Try
             Dim API_update As New Data.Dachzeichnung
-            API_update = CType(Me.Zeichnung_XML_updateTabelleVonZFADateiMitFaktuellemCode(API_update, True, False), Data.Dachzeichnung)
+            API_update = CType(Me.toDatenDachzeichnung(API_update, True, False), Data.Dachzeichnung)
 
             ' The undo snapshot is raised before anything changes, so it still contains the
             ' module.

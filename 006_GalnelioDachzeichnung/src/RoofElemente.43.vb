@@ -19,7 +19,7 @@ Partial Public Class RoofElemente
 
         'Stand für Undo / Redo merken
         Dim p_lastDach As New Data.Dachzeichnung
-        p_lastDach = manageLastDachzeichnung(p_lastDach, True, False)
+        p_lastDach = toDatenDachzeichnung(p_lastDach, True, False)
 
         ' For non-180 orientations with the AUFSTAENDERUNG mount, snaplines must be refreshed
         ' first; otherwise the control only redraws and nothing is shifted. This exit comes
@@ -153,7 +153,7 @@ Partial Public Class RoofElemente
 
         Try
             Dim p_lastDach As New Data.Dachzeichnung
-            p_lastDach = manageLastDachzeichnung(p_lastDach, True, False)
+            p_lastDach = toDatenDachzeichnung(p_lastDach, True, False)
 
             RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Typ.ArbeitsSchritte.STOEROBJEKT_LOESCHEN, p_lastDach)
 

@@ -259,7 +259,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 Me.CopyDachobjekt(obj)
                 Me.removeDisturbObjekt(obj.Ki)
                 'Hinzugefügte Module aus dem Dach entfernen
-                Me.removeModul(obj.ID)
+                Me.DeleteModul(obj.ID)
 
                 ' Clearing the module list marks the roof object as the clipboard content.
                 m_listSelektiertePVModuleDieKopiertWerdenSollen = Nothing

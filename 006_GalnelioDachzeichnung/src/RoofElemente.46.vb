@@ -50,7 +50,7 @@ Partial Public Class RoofElemente
                         ' afterwards. This way the undo step holds the state before the paste,
                         ' so keep this order.
                         Dim event_dach As Dachzeichnung.Data.Dachzeichnung = New Dachzeichnung.Data.Dachzeichnung()
-                        event_dach = saveDachzeichnung(event_dach, True, False)
+                        event_dach = toDatenDachzeichnung(event_dach, True, False)
 
                         ' The block paste only runs when the selection fills a complete grid,
                         ' e.g. 2 columns × 3 rows = 6 modules. For any other shape nothing is
@@ -66,7 +66,7 @@ Partial Public Class RoofElemente
                     Else
 
                         Dim event_dach2 As Dachzeichnung.Data.Dachzeichnung = New Dachzeichnung.Data.Dachzeichnung()
-                        event_dach2 = saveDachzeichnung(event_dach2, True, False)
+                        event_dach2 = toDatenDachzeichnung(event_dach2, True, False)
 
                         ' Without a selected object rectangle, the modules are placed by
                         ' dimension from the top left rather than at the mouse position.

@@ -178,7 +178,7 @@ Partial Public Class RoofElemente
             RaiseEvent eventGestellsystemSchienenVerlaengern(Me, Richtung.RECHTS, pvm)
         Next
         Me.Invalidate(False)
-        Me.setzeZoom(1.0F / Me.ScaleFactor)
+        Me.zoomen(1.0F / Me.ScaleFactor)
 
         RaiseEvent WaitingStatusChanged(False)
     End Sub
@@ -210,7 +210,7 @@ Partial Public Class RoofElemente
             RaiseEvent eventGestellsystemSchienenVerlaengern(Me, Richtung.LINKS, pvm)
         Next
         Me.Invalidate(False)
-        Me.setzeZoom(1.0F / Me.ScaleFactor)
+        Me.zoomen(1.0F / Me.ScaleFactor)
 
         RaiseEvent WaitingStatusChanged(False)
     End Sub

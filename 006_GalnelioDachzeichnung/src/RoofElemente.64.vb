@@ -56,7 +56,7 @@ Partial Public Class RoofElemente
 									   ByVal p_wieWeitSollVerschobenWerden_PointF As PointF)
 		Dim bisWohinR As New Data.Dachzeichnung
 		' The snapshot is taken before any shift so the undo data holds the state before the move.
-		bisWohinR = Me.RedoMe(bisWohinR, True, False)
+		bisWohinR = Me.toDatenDachzeichnung(bisWohinR, True, False)
 
 		Select Case p_HotKeyID
 
@@ -89,7 +89,7 @@ Partial Public Class RoofElemente
 	Private Sub verschiebeSelektionEinfach_cm(ByVal p_HotKeyID As String,
 									   ByVal p_wieWeitSollVerschobenWerden As Single)
 		Dim bisWohinR As New Data.Dachzeichnung
-		bisWohinR = Me.RedoMe(bisWohinR, True, False)
+		bisWohinR = Me.toDatenDachzeichnung(bisWohinR, True, False)
 		Select Case p_HotKeyID
 			Case String.Format("{0}ft", "l")
 				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden, True, bisWohinR)

@@ -142,14 +142,14 @@ Partial Public Class RoofElemente
         ' The snapshot is taken and handed out before the delete, so the undo step holds the state
         ' before the change.
         Dim vorher As Data.Dachzeichnung = New Data.Dachzeichnung
-        vorher = CType(warnungWennGestellsystem(vorher, True, False), Data.Dachzeichnung)
+        vorher = CType(toDatenDachzeichnung(vorher, True, False), Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_LOESCHEN, vorher)
         Me.deleteSelectetModulField()
     End Sub
 
     Private Sub DeleteAllModuleItem_Click(sender As System.Object, e As System.EventArgs)
         Dim vorher As Data.Dachzeichnung = New Data.Dachzeichnung
-        vorher = CType(warnungWennGestellsystem(vorher, True, False), Data.Dachzeichnung)
+        vorher = CType(toDatenDachzeichnung(vorher, True, False), Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_LOESCHEN, vorher)
         Me.deleteAllModulFields()
     End Sub
@@ -171,19 +171,19 @@ Partial Public Class RoofElemente
     End Sub
     Private Sub AddModulItem_Click(sender As System.Object, e As System.EventArgs)
         Dim vorher As Data.Dachzeichnung = New Data.Dachzeichnung
-        vorher = CType(warnungWennGestellsystem(vorher, True, False), Data.Dachzeichnung)
+        vorher = CType(toDatenDachzeichnung(vorher, True, False), Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, vorher)
         Me.AddModulQuerOderLaenge(True)
     End Sub
     Private Sub AddModulQuerformatItem_Click(sender As System.Object, e As System.EventArgs)
         Dim vorher As Data.Dachzeichnung = New Data.Dachzeichnung
-        vorher = CType(warnungWennGestellsystem(vorher, True, False), Data.Dachzeichnung)
+        vorher = CType(toDatenDachzeichnung(vorher, True, False), Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, vorher)
         Me.AddModulQuerOderLaenge(False)
     End Sub
     Private Sub AddModulVollItem_Click(sender As System.Object, e As System.EventArgs)
         Dim vorher As Data.Dachzeichnung = New Data.Dachzeichnung
-        vorher = CType(warnungWennGestellsystem(vorher, True, False), Data.Dachzeichnung)
+        vorher = CType(toDatenDachzeichnung(vorher, True, False), Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, vorher)
         Me.AddModulVoll(True, Nothing, -1)
     End Sub

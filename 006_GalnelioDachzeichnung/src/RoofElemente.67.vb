@@ -11,7 +11,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
         'Event melden der nächsten Arbeitsschritte
         Dim neueDaten As New Galnelio.Dachzeichnung.Data.Dachzeichnung
-        neueDaten = Naechster_NeueDatenErstellen(neueDaten, True, False)
+        neueDaten = toDatenDachzeichnung(neueDaten, True, False)
         ' This is raised before AddModulVoll, so listeners receive the data as it was before the
         ' modules change.
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, neueDaten)

@@ -91,7 +91,7 @@ Partial Public Class RoofElemente
 		If m_ScaleFactor > 1 Then
 			m_ScaleFactor = 1
 			m_zoomCounts = 0
-			setZoom(1)
+			SetScale(1)
 		End If
 
 		successful = False
@@ -282,7 +282,7 @@ Partial Public Class RoofElemente
 		dachz = New Data.Dachzeichnung()
 
 		'wird zum eindeutigen Laden der Daten in den Überlauf gegeben.
-		dachz = generateDachzeichnungPositions(dachz, True, False)
+		dachz = toDatenDachzeichnung(dachz, True, False)
 
 		RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, dachz)
 

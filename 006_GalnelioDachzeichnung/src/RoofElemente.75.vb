@@ -48,7 +48,7 @@ Partial Public Class RoofElemente
                     selektiertesKabel = k
                     For Each asdpvm In Me.listeAnschlussDosenPVModul
                         If asdpvm.KabelID = k.KabelID OrElse asdpvm.KabelIDEnde = k.KabelID Then
-                            pvm = Me.getPVModuleMitAnschlussDoseId(asdpvm.AnschlussDoseID)
+                            pvm = Me.getModulUeberIDAnschlossDose(asdpvm.AnschlussDoseID)
                             Me.loescheKabelDesStranges(pvm.reihenFolge, pvm.PVModulIdentifikation.UNTID)
                             Exit For
                         End If

@@ -191,7 +191,7 @@ Partial Public Class RoofElemente
         End If
 
         'Anschlussdose herausfinden
-        Dim Anschlussdose As Controls.AnschlussDosePVModul = Me.getAnschlussDosePVModulVonModul(p_Modul.Name)
+        Dim Anschlussdose As Controls.AnschlussDosePVModul = Me.getAnschlussDoseFuerModul(p_Modul.Name)
 
         Dim Kabel As Controls.Kabel = Nothing
 

@@ -82,7 +82,7 @@ Partial Public Class RoofElemente
         Dim anschlussDose As AnschlussDosePVModul
         For Each currentPV As PVModul In listePV
             If currentPV.IDAnschlussDose <> -1 Then
-                anschlussDose = CType(Me.getElementUeberID(currentPV.IDAnschlussDose), AnschlussDosePVModul)
+                anschlussDose = CType(Me.getAnschlussDoseUeberID(currentPV.IDAnschlussDose), AnschlussDosePVModul)
                 ' Cable IDs of -1 mean no cable. Connected or special cables are left unselected.
                 If anschlussDose.IDErstesKabel > -1 AndAlso Not Me.getKabelUeberID(anschlussDose.IDErstesKabel).isKabelConnectedOrSpecial Then Me.getKabelUeberID(anschlussDose.IDErstesKabel).selectKabel(True)
                 If anschlussDose.IDZweitesKabel > -1 AndAlso Not Me.getKabelUeberID(anschlussDose.IDZweitesKabel).isKabelConnectedOrSpecial Then Me.getKabelUeberID(anschlussDose.IDZweitesKabel).selectKabel(True)
@@ -103,7 +103,7 @@ Partial Public Class RoofElemente
         Dim anschlussDose As AnschlussDosePVModul
         For Each currentPV As PVModul In listePV
             If currentPV.IDAnschlussDose <> -1 Then
-                anschlussDose = CType(Me.getElementUeberID(currentPV.IDAnschlussDose), AnschlussDosePVModul)
+                anschlussDose = CType(Me.getAnschlussDoseUeberID(currentPV.IDAnschlussDose), AnschlussDosePVModul)
                 If anschlussDose.IDErstesKabel > -1 AndAlso Not Me.getKabelUeberID(anschlussDose.IDErstesKabel).isKabelConnectedOrSpecial Then Me.getKabelUeberID(anschlussDose.IDErstesKabel).selectKabel(True)
                 If anschlussDose.IDZweitesKabel > -1 AndAlso Not Me.getKabelUeberID(anschlussDose.IDZweitesKabel).isKabelConnectedOrSpecial Then Me.getKabelUeberID(anschlussDose.IDZweitesKabel).selectKabel(True)
             End If

@@ -26,8 +26,6 @@ Partial Public Class RoofElemente
     Public Property AktuellesKabel As Object
 
 
-    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p1 As Object)
-    End Sub
 
     Public Property AnschlussDoseGroesse As Single
 
@@ -565,9 +563,6 @@ Partial Public Class RoofElemente
     Public Sub NachVerschieben()
     End Sub
 
-    Public Function Naechster_NeueDatenErstellen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub NeuNummerierenModule()
     End Sub
@@ -642,9 +637,6 @@ Partial Public Class RoofElemente
     Public Sub RecalcRoofEinheit()
     End Sub
 
-    Public Function RedoMe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Property ReferenzModul As Object
@@ -802,9 +794,6 @@ Partial Public Class RoofElemente
 
     Public Property ShowVerschiebungsInfo As Boolean
 
-    Public Function SichererAbruf(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property SichtbareModuleAnzahl As Integer
 
@@ -976,9 +965,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Function Zeichnung_XML_updateTabelleVonZFADateiMitFaktuellemCode(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property Zeichung2D_Size_px As Single
 
@@ -1049,17 +1035,11 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Sub clearDachobject()
-    End Sub
 
-    Public Sub clearLists()
-    End Sub
 
     Public Sub clearMarkingRect(ByVal p1 As Object)
     End Sub
 
-    Public Sub clearVerschattung()
-    End Sub
 
     Public Property cmTOpx As Object
 
@@ -1067,9 +1047,6 @@ Partial Public Class RoofElemente
 
     Public Property cm_hoehe_wiederholung As Single
 
-    Public Function cm_pro_Pixel(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function copyAndPasteObjekt(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
@@ -1094,18 +1071,12 @@ Partial Public Class RoofElemente
     Public Sub deleteAllModulFields()
     End Sub
 
-    Public Sub deleteKabel(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
-    Public Sub deleteSelectedKabel(ByVal p1 As Object)
-    End Sub
 
 
     Public Sub deleteSelectetModulField()
     End Sub
 
-    Public Sub deselectAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Property dickePVModulmitZoom As Single
 
@@ -1113,33 +1084,20 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub entferneAnschlussDoseAusSelektion(ByVal p1 As Object)
-    End Sub
 
     Public Function entferneModulAusErstemStrang(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
     End Function
 
-    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p1 As Object)
-    End Sub
 
-    Public Function generateDachzeichnungPositions(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property gesamtBreite As Single
 
 
 
-    Public Function getAnschlussDosePVModulVonModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
 
-    Public Function getAnzahlKabel() As Integer
-        Return 0
-    End Function
 
 
     Public Function getAufstaenderung(ByVal p1 As Object) As Object
@@ -1170,9 +1128,6 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getElementUeberID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Property getGapBottom As Object
@@ -1223,22 +1178,13 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getPVModulByName(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
         Return Nothing
     End Function
 
-    Public Function getPVModuleMitAnschlussDoseId(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function getPixelProsm_x() As Object
-        Return Nothing
-    End Function
 
     Public Function getQuerlatteArt(ByVal p1 As Object) As Object
         Return Nothing
@@ -1413,9 +1359,6 @@ Partial Public Class RoofElemente
 
     Public Property m_moduleAbstand As Single
 
-    Public Function manageLastDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property markierterBereich As RectangleF
 
@@ -1473,8 +1416,6 @@ Partial Public Class RoofElemente
     Public Sub removeDisturbObjekt(ByVal p1 As Object)
     End Sub
 
-    Public Sub removeModul(ByVal p1 As Object)
-    End Sub
 
     Public Sub reorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1497,9 +1438,6 @@ Partial Public Class RoofElemente
 
     Public Property roof_width_cm As Single
 
-    Public Function saveDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub saveRoofBuffer()
     End Sub
@@ -1513,8 +1451,6 @@ Partial Public Class RoofElemente
     Public Sub selectedRoofIndexshiftStart(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub selectiereAllePVModules()
-    End Sub
 
     Public Sub selectionModuleAborted()
     End Sub
@@ -1533,8 +1469,6 @@ Partial Public Class RoofElemente
     Public Sub setVertikalOderHorizontalGridOnSelectedDachkonstruktion()
     End Sub
 
-    Public Sub setZoom(ByVal p1 As Object)
-    End Sub
 
     Public Sub setzeAufstaenderung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1549,8 +1483,6 @@ Partial Public Class RoofElemente
     Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub setzeZoom(ByVal p1 As Object)
-    End Sub
 
     Public Sub sortiereHorVertKabel(ByVal p1 As Object)
     End Sub
@@ -1573,9 +1505,6 @@ Partial Public Class RoofElemente
     Public Sub updateDatagrid()
     End Sub
 
-    Public Function warnungWennGestellsystem(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Sub zeichneStrangverschaltungNeu(ByVal p1 As Object, ByVal p2 As Object)
@@ -1800,9 +1729,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function selectiereAllePVModule() As Object
-        Return Nothing
-    End Function
 
 
 
@@ -2510,6 +2436,89 @@ Partial Public Class RoofElemente
 
     Public Function GetAbstand_mm(ByVal p_Modul As Controls.PVModul) As Size
         Return p_Modul.Modulabstand
+    End Function
+
+
+    ''' <summary>Das Modul mit dem Namen.</summary>
+    Public Function getPVModulByName(ByVal p_Name As String) As Controls.PVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_Name Then Return modul
+        Next
+        Return Nothing
+    End Function
+
+    Public Sub selectiereAllePVModules()
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            modul.Selektiert = True
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub clearDachobject()
+        Me.ListeStoerObjekte.Clear()
+    End Sub
+
+    Public Sub clearVerschattung()
+        If m_arrSchatten IsNot Nothing Then m_arrSchatten.Clear()
+    End Sub
+
+    ''' <summary>Leert die Listen der Module, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
+    Public Sub clearLists()
+        Me.ListePVModule.Clear()
+        Me.ListeDachkonstruktion.Clear()
+        Me.listeQuerlattung.Clear()
+        Me.ListeSchienen.Clear()
+        Me.RafterPoints.Clear()
+        Me.ListeBuegel.Clear()
+        Me.ListeVerblechungen.Clear()
+        Me.listeAnschlussDosenPVModul.Clear()
+        Me.listeKabel.Clear()
+    End Sub
+
+    Public Function getAnzahlKabel() As Integer
+        Return Me.listeKabel.Count
+    End Function
+
+    Public Sub deleteKabel(ByVal p_Kabel As Controls.Kabel, ByVal p_NeuZeichnen As Boolean)
+        If p_Kabel Is Nothing Then Exit Sub
+        Me.listeKabel.Remove(p_Kabel)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub deleteSelectedKabel(ByVal p_NeuZeichnen As Boolean)
+        For Each kabel As Controls.Kabel In Me.getSelectedKabel()
+            Me.listeKabel.Remove(kabel)
+        Next
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        If Not listeSelectiereAnschlussDosen.Contains(p_Dose) Then listeSelectiereAnschlussDosen.Add(p_Dose)
+        p_Dose.Selected = True
+    End Sub
+
+    Public Sub entferneAnschlussDoseAusSelektion(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        listeSelectiereAnschlussDosen.Remove(p_Dose)
+        p_Dose.Selected = False
+    End Sub
+
+    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+    End Sub
+
+    Public Sub deselectAnschlussDose(ByVal p_Dose As Controls.AnschlussDosePVModul, ByVal p_NeuZeichnen As Boolean)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel je cm der Zeichnung.</summary>
+    Public Function getPixelProsm_x() As Single
+        Return Me.ScaleFactor
+    End Function
+
+    ''' <summary>Strecke in Pixel als cm, auf eine Nachkommastelle gerundet.</summary>
+    Public Function cm_pro_Pixel(ByVal p_Pixel As Single) As Single
+        Return CSng(System.Math.Round(p_Pixel / Me.ScaleFactor, 1))
     End Function
 
 End Class

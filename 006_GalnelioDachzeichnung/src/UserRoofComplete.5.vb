@@ -236,7 +236,7 @@ Partial Public Class UserRoofComplete
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub selectiereAllePVModule()
-        Me.RoofElemente1.selectiereAllePVModule()
+        Me.RoofElemente1.selectiereAllePVModules()
     End Sub
 
     ''' <summary>
