@@ -2,6 +2,12 @@ Namespace Data
 
 Partial Class Dreiecksgaube
 
+    Public Sub New(ByVal p_Dreiecksgaube As Dreiecksgaube)
+        MyBase.New(p_Dreiecksgaube)
+        m_a_Breite_m = p_Dreiecksgaube.m_a_Breite_m
+        m_d_Schraege_m = p_Dreiecksgaube.m_d_Schraege_m
+    End Sub
+
     Public Sub New()
         MyBase.New()
     End Sub

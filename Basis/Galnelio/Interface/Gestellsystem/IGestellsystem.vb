@@ -1,6 +1,13 @@
 Namespace Galnelio.Interface.Gestellsystem
 
     Public Interface IGestellsystem
+        Inherits System.Xml.Serialization.IXmlSerializable
+
+        ReadOnly Property Aufstaenderungswinkel_Grad As Decimal
+        ReadOnly Property NeigungWinkel_Grad As Integer
+        ReadOnly Property GesamtHoehe_mm As Double
+        ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
+        ReadOnly Property VertikalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal
     End Interface
 
 End Namespace

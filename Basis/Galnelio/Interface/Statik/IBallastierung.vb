@@ -1,6 +1,18 @@
 Namespace Galnelio.Interface.Statik
 
+    ''' <summary>
+    ''' Ballast of a module as the roof drawing shows it: count, label, colour and the values at
+    ''' its sides (Double.MinValue marks a side without a value).
+    ''' </summary>
     Public Interface IBallastierung
+        ReadOnly Property Anzahl As Integer
+        ReadOnly Property Beschriftung As String
+        ReadOnly Property Color As System.Drawing.Color
+        ReadOnly Property Lila As Double
+        ReadOnly Property Rauch As Double
+        ReadOnly Property Blau As Double
+        ReadOnly Property Orange As Double
+        ReadOnly Property Gelb As Double
     End Interface
 
 End Namespace

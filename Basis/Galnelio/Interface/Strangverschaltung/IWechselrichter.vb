@@ -5,6 +5,8 @@ Namespace Galnelio.Interface.Strangverschaltung
     ''' </summary>
     Public Interface IWechselrichter
         ReadOnly Property Artikelnummer As String
+        ReadOnly Property Bezeichnung As String
+        ReadOnly Property Hersteller As String
     End Interface
 
 End Namespace
