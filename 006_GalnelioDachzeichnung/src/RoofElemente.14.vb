@@ -91,7 +91,7 @@ Partial Public Class RoofElemente
             For Each tempStoerobjekt As Data.Dachobjekt In tempListeStoerObjekte
                 Try
                     ' A failed removal is swallowed, so the remaining objects are still processed.
-                    If parentRoof.DatenDachzeichnung.ListeDachobjekte.Contains(tempStoerobjekt) Then parentRoof.DatenDachzeichnung.ListeDachobjekte.Remove(tempStoerobjekt)
+                    If parentRoof.DatenZeichnung.ListeDachobjekte.Contains(tempStoerobjekt) Then parentRoof.DatenZeichnung.ListeDachobjekte.Remove(tempStoerobjekt)
                 Catch ex As Exception
                 End Try
             Next
@@ -155,7 +155,7 @@ Partial Public Class RoofElemente
 
         ' If the roof type still has no construction of its own kind, it is generated. At most one
         ' branch runs.
-        If getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
+        If p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.SPARRENDACH).Count = 0 Then
             SetDachkonstruktion(True)
         ElseIf getDachObjekt(p_DatenDachzeichnung) = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso getDachkonstruktion(Galnelio.Typ.Dachkonstruktion.PFETTENDACH).Count = 0 Then
             SetDachkonstruktion(True)

@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
 		Me.VerblechungOffsetOben = CSng(Me.VerblechungOffsetOben + offsetOben / 10)
 		Me.VerblechungOffsetUnten = CSng(Me.VerblechungOffsetUnten + offsetUnten / 10)
 
-		If p_Position Is Nothing Then
+		If p_Position = Typ.StartPosition.UNBEKANNT Then
 			p_Position = StartPosition.LINKSOBEN
 		End If
 
@@ -84,7 +84,7 @@ Partial Public Class RoofElemente
 		RaiseEvent WaitingStatusChanged(True)
 
 		'Das Bild muss nur einmal verkleinert werden
-		dachBildVerkleinert = parentRoof.Bild_Verkleinert(parentRoof.DachBild, parentRoof.BildGroesse)
+		dachBildVerkleinert = parentRoof.Bild_Verkleinert(parentRoof.RoofElemente1.pictureBoxRoof, parentRoof.BildGroesse)
 		bild = Nothing
 
 		'Der Zoom wird zurückgesetzt
@@ -124,7 +124,7 @@ Partial Public Class RoofElemente
 
 			RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, p_IstHochkant, abstand, p_ModulVertikalAbstand_mm)
 
-			modulGroesse = parentRoof.ModulGroesse(p_IstHochkant)
+			modulGroesse = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
 
 			'Startpunkt und Richtung der Spalten und Reihen
 			Select Case p_Position
@@ -176,7 +176,7 @@ Partial Public Class RoofElemente
 			End If
 
 			anzahlPlatziert = 0
-			istGezoomt = Me.ZoomFaktor > 1
+			istGezoomt = Me.ScaleFactor > 1
 			belegteRegion = Me.BelegterBereich
 			gueltigerBereich = GetRegionValidReal(0D, False)
 			resetAuswahl()

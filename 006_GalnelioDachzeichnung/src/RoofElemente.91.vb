@@ -29,9 +29,9 @@ Partial Public Class RoofElemente
 
         If kabelAnschlussDoseMap Is Nothing Then
             kabelLinkeAnschlussDose = True
-        ElseIf GetPVModul(kabelAnschlussDoseMap.ID).PositionY <> GetPVModul(m_AnschlussDoseUnterMaus.ID).PositionY Then
+        ElseIf getModulUeberIDAnschlossDose(kabelAnschlussDoseMap.IDAnschlussDose).PositionY <> getModulUeberIDAnschlossDose(m_AnschlussDoseUnterMaus.IDAnschlussDose).PositionY Then
             kabelLinkeAnschlussDose = True
-        ElseIf GetPVModul(kabelAnschlussDoseMap.ID).PositionX <> GetPVModul(m_AnschlussDoseUnterMaus.ID).PositionX Then
+        ElseIf getModulUeberIDAnschlossDose(kabelAnschlussDoseMap.IDAnschlussDose).PositionX <> getModulUeberIDAnschlossDose(m_AnschlussDoseUnterMaus.IDAnschlussDose).PositionX Then
             kabelLinkeAnschlussDose = True
         ElseIf kabelAnschlussDoseMap.ID = m_AnschlussDoseUnterMaus.ID Then
             kabelLinkeAnschlussDose = True
@@ -51,7 +51,7 @@ Partial Public Class RoofElemente
         ' segment is added.
         If AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X = m_AnschlussDoseUnterMaus.Location.X AndAlso _
            AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y = m_AnschlussDoseUnterMaus.Location.Y Then
-            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
         Else
             Dim abstand_X_KabelEndeAnAnschlussDose_cm As Decimal = Math.Abs(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X - m_AnschlussDoseUnterMaus.Location.X)
             Dim abstand_Y_KabelEndeAnAnschlussDose_cm As Decimal = Math.Abs(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y - m_AnschlussDoseUnterMaus.Location.Y)
@@ -62,21 +62,21 @@ Partial Public Class RoofElemente
                 'Das Kabel horizontal
                 Dim kabelImport As New PointF(m_AnschlussDoseUnterMaus.Location.X, _
                                               AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).Y)
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             ElseIf abstand_Y_KabelEndeAnAnschlussDose_cm > abstand_X_KabelEndeAnAnschlussDose_cm Then
                 'Als senkrechtes Kabel
                 Dim kabelImport As New PointF(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X, _
                                               m_AnschlussDoseUnterMaus.Location.Y)
                 ' A tie (dx = dy) takes the same vertical corner as this branch.
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             Else
                 'Die klassische Funktion
                 Dim kabelImport As New PointF(AktuellesKabel.listeVerlaufKabel(AktuellesKabel.listeVerlaufKabel.Count - 1).X, _
                                               m_AnschlussDoseUnterMaus.Location.Y)
-                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+                AktuellesKabel.KabelpunktHinzufuegen(kabelImport, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
             End If
 
-            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + OffsetY_cm, m_ScaleFactor / parentRoof.ScaleFactor)
+            AktuellesKabel.KabelpunktHinzufuegen(m_AnschlussDoseUnterMaus.Location, AnschlussDoseGroesse / 2 + m_OffsetXTemp_cm, AnschlussDoseGroesse / 2 + m_OffsetYTemp_cm, m_ScaleFactor / parentRoof.ScaleFactor)
         End If
 
         ' Every entry with this ID is marked, not just the first.
@@ -153,9 +153,9 @@ Partial Public Class RoofElemente
 
             ' -1 means no box or no cable; those are skipped before the lookup.
             If modul.AnschlussDoseID = -1 Then Continue For
-            Dim anschlussDose As AnschlussDosePVModul = GetAnschlussDose(modul.AnschlussDoseID)
+            Dim anschlussDose As AnschlussDosePVModul = getAnschlussDoseUeberID(modul.AnschlussDoseID)
             If anschlussDose.KabelIDAnfang = -1 Then Continue For
-            If GetKabel(GetAnschlussDose(modul.AnschlussDoseID).KabelIDAnfang).FormDesKabels <> enumFormDesKabels.KabelAnfang Then Continue For
+            If getKabelUeberID(getAnschlussDoseUeberID(modul.AnschlussDoseID).KabelIDAnfang).FormDesKabels <> enumFormDesKabels.KabelAnfang Then Continue For
 
             kabelVorhanden = True
 
@@ -188,9 +188,9 @@ Partial Public Class RoofElemente
             If modul.PositionX <> minX Then Continue For
 
             If modul.AnschlussDoseID = -1 Then Continue For
-            Dim anschlussDose As AnschlussDosePVModul = GetAnschlussDose(modul.AnschlussDoseID)
+            Dim anschlussDose As AnschlussDosePVModul = getAnschlussDoseUeberID(modul.AnschlussDoseID)
             If anschlussDose.KabelIDEnde = -1 Then Continue For
-            If GetKabel(anschlussDose.KabelIDEnde).FormDesKabels <> enumFormDesKabels.KabelEnde Then Continue For
+            If getKabelUeberID(anschlussDose.KabelIDEnde).FormDesKabels <> enumFormDesKabels.KabelEnde Then Continue For
 
             kabelVorhanden = True
 
