@@ -171,6 +171,10 @@ Partial Class AnschlussDosePVModul
     Public Sub onClick()
     End Sub
 
+
+    Public Sub SetKabel(ByVal p1 As Object)
+    End Sub
+
 End Class
 
 End Namespace

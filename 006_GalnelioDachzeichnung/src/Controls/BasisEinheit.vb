@@ -138,7 +138,7 @@ Namespace Controls
                     End If
                 Next
                 If (Not vorhanden) Then
-                    Throw New Exception(ObjectSprachExtension.GetSprache(2326))
+                    Throw New Exception(Global.Galnelio.Sprache.Sprache.getText(2326))
                 End If
             Next
         End Sub

@@ -70,6 +70,9 @@ Partial Class Dachkonstruktion
 
     Public Property isPfette As Boolean
 
+    Public Property Bearbeitbar As Boolean
+
+
 End Class
 
 End Namespace

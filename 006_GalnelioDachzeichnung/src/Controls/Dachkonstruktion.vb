@@ -35,8 +35,8 @@ Namespace Controls
             Dim newContextMenu As New ContextMenu
             Dim newMenuItem As New Galnelio.Zeichnung.Controls.Menue.MenuItem
 
-            newMenuItem.Name = ModulSprache.getMenutextByKey(1016)
-            newMenuItem.TextKey = ModulSprache.getMenutextByKey(1040)
+            newMenuItem.Name = Global.Galnelio.Sprache.Sprache.getText(1016)
+            newMenuItem.TextKey = Global.Galnelio.Sprache.Sprache.getText(1040)
             newContextMenu.MenuItems.Add(newMenuItem)
             newMenuItem.Visible = True
             AddHandler newMenuItem.Click, AddressOf DeleteItem_Click
@@ -447,15 +447,15 @@ Namespace Controls
             If dachtyp = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                 ' For rafters, the tooltip shows the distance from the origin to the element's
                 ' centre line. Example: left 130, origin 100 and width 8 give 34.
-                tooltipText = ModulSprache.getMeldung(1122) & (CInt(Me.leftInCM - Me.parentRoofElemente.Origin_cm.X + Me.Size_cm.Width / 2)).ToString & ModulSprache.getMeldung(1130)
+                tooltipText = Global.Galnelio.Sprache.Sprache.getText(1122) & (CInt(Me.leftInCM - Me.parentRoofElemente.Origin_cm.X + Me.Size_cm.Width / 2)).ToString & Global.Galnelio.Sprache.Sprache.getText(1130)
 
             ElseIf dachtyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                 'oberkante messen
-                tooltipText = ModulSprache.getMeldung(1142) & (CInt(Me.parentRoofElemente.Origin_cm.Y - Me.topInCM - Me.Size_cm.Height / 2)).ToString & ModulSprache.getMeldung(1130)
+                tooltipText = Global.Galnelio.Sprache.Sprache.getText(1142) & (CInt(Me.parentRoofElemente.Origin_cm.Y - Me.topInCM - Me.Size_cm.Height / 2)).ToString & Global.Galnelio.Sprache.Sprache.getText(1130)
             End If
 
             ' Types other than rafter and purlin get only the name and the separator text.
-            Me.setToolTipText(Me.Name & ModulSprache.getMeldung(1152) & tooltipText)
+            Me.setToolTipText(Me.Name & Global.Galnelio.Sprache.Sprache.getText(1152) & tooltipText)
 
         End Sub
         Private Sub pictureBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -158,6 +158,7 @@ Partial Class Dachobjekt
 
     Public Property getBoundingRechteckYInRoof As Single
 
+
 End Class
 
 End Namespace

@@ -52,6 +52,14 @@ Partial Class Kabel
 
     Public Property Selektiert As Boolean
 
+
+    Public Property Nummer As Integer
+
+    Public Sub PointFinWaypoint_cmME_bearbeitung(ByVal p1 As System.Drawing.PointF, ByVal p2 As Single, ByVal p3 As Single, ByVal p4 As Single)
+    End Sub
+
+    Public Property isKabelConnectedOrSpecial As Boolean
+
 End Class
 
 End Namespace

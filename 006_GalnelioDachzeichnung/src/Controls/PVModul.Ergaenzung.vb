@@ -441,6 +441,11 @@ Partial Class PVModul
 
     Public Property isSpecialObject As Boolean
 
+    Public Property Modul As Integer
+
+    Public Property Spalte As Object
+
+
 End Class
 
 End Namespace

@@ -19,6 +19,7 @@ Partial Class RafterPoint
 
     Public Property ClipID As Object
 
+
 End Class
 
 End Namespace

@@ -24,6 +24,7 @@ Partial Class Rail
     Public Sub SetIsSelected(ByVal p1 As Boolean)
     End Sub
 
+
 End Class
 
 End Namespace

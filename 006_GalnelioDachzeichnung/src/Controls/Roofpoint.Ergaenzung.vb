@@ -27,6 +27,9 @@ Partial Class Roofpoint
     Public Sub loeschen()
     End Sub
 
+    Public Property SquareSide As Single
+
+
 End Class
 
 End Namespace

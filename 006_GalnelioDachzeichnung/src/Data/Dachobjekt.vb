@@ -45,9 +45,9 @@ Namespace Data
         ''' </summary>
         Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
             Select Case p_reader.LocalName
-                Case TypBezeichner.Bild.getBezeichnung
+                Case Sprache.XmlDachzeichnung.Bild
                     m_Bild = XMLStringToImage(p_reader.ReadElementString)
-                Case TypBezeichner.BildAnzeigen.getBezeichnung
+                Case Sprache.XmlDachzeichnung.BildAnzeigen
                     m_BildAnzeigen = XMLStringToBoolean(p_reader.ReadElementString, False)
                 Case Else
                     Return MyBase.ReadXmlSelect(p_reader)
@@ -61,9 +61,9 @@ Namespace Data
             ' The picture element is written only when a picture exists. On reading, a missing
             ' element leaves m_Bild as it was.
             If m_Bild IsNot Nothing Then
-                p_writer.WriteElementString(TypBezeichner.Bild.getBezeichnung, ImageToXMLString(m_Bild))
+                p_writer.WriteElementString(Sprache.XmlDachzeichnung.Bild, ImageToXMLString(m_Bild))
             End If
-            p_writer.WriteElementString(TypBezeichner.BildAnzeigen.getBezeichnung, XmlConvert.ToString(m_BildAnzeigen))
+            p_writer.WriteElementString(Sprache.XmlDachzeichnung.BildAnzeigen, XmlConvert.ToString(m_BildAnzeigen))
         End Sub
 
 

@@ -392,10 +392,10 @@ Partial Public Class Dachzeichnung
         Dim MeldungWennKeineVerschattung As String = ""
 
         If p_WunschMonatNr = -1 Then
-            MeldungWennKeineVerschattung = DirectCast(Lng.dictLabels.Item(2230), String)
+            MeldungWennKeineVerschattung = DirectCast(Global.Galnelio.Sprache.Sprache.getText(2230), String)
         Else
             ' The label key is 450 plus the month, e.g. March gives 453; the whole year uses 2230.
-            MeldungWennKeineVerschattung = DirectCast(Lng.dictLabels.Item(450 + p_WunschMonatNr), String)
+            MeldungWennKeineVerschattung = DirectCast(Global.Galnelio.Sprache.Sprache.getText(450 + p_WunschMonatNr), String)
         End If
 
     End Sub

@@ -159,6 +159,14 @@ Partial Class Dachzeichnung
 
     Public Property Ausrichtung As Single
 
+    Public Property UnverschalteteModulanzahl As Integer
+
+    Public Property PfettenVertikal As Boolean
+
+    Public Property pvConfig As Object
+
+    Public Property istBlechdach As Boolean
+
 End Class
 
 End Namespace

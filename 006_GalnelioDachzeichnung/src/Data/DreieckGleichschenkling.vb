@@ -34,9 +34,9 @@ Namespace Data
 #Region "XML Lesen und Schreiben"
         Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
             Select Case p_reader.LocalName
-                Case Is = ConstDreieckG.xmlH
+                Case Is = Sprache.XmlDachzeichnung.H_Hoehe_m
                     H_Hoehe_m = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString, 0)
-                Case Is = ConstDreieckG.xmlG
+                Case Is = Sprache.XmlDachzeichnung.G_Grundlinie_m
                     G_Grundlinie_m = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString, 0)
                 Case Else
                     ' Elements this class does not know go to the base class so its shared fields
@@ -51,9 +51,9 @@ Namespace Data
 
             ' XmlConvert writes the decimal without culture formatting, so the decimal separator
             ' does not depend on the machine's locale.
-            p_writer.WriteElementString(ConstDreieckG.xmlG, System.Xml.XmlConvert.ToString(m_G_Grundlinie_m))
+            p_writer.WriteElementString(Sprache.XmlDachzeichnung.G_Grundlinie_m, System.Xml.XmlConvert.ToString(m_G_Grundlinie_m))
 
-            p_writer.WriteElementString(ConstDreieckG.xmlH, System.Xml.XmlConvert.ToString(m_H_Hoehe_m))
+            p_writer.WriteElementString(Sprache.XmlDachzeichnung.H_Hoehe_m, System.Xml.XmlConvert.ToString(m_H_Hoehe_m))
 
         End Sub
 

@@ -20,18 +20,18 @@ Namespace Data
             l_xml = p_reader.LocalName
 
             ' Common item data is read by the base class.
-            If l_xml = Constantes.XMLTag.ItemDaten Then
+            If l_xml = Sprache.XmlDachzeichnung.ItemDaten Then
                 Return MyBase.ReadXmlSelect(p_reader)
             End If
 
             Select Case l_xml
-                Case Constantes.XMLTag.Data_a_Breite_m
+                Case Sprache.XmlDachzeichnung.Data_a_Breite_m
                     ' Each value is read with 0D as the fallback. ReadElementString consumes the
                     ' element, so the reader moves on.
                     Me.m_a_Breite_m = Helper.XML.XMLStringToDecimal(p_reader.ReadElementString, 0D)
-                Case Constantes.XMLTag.Data_d_Schraege_m
+                Case Sprache.XmlDachzeichnung.Data_d_Schraege_m
                     Me.m_d_Schraege_m = Helper.XML.XMLStringToDecimal(p_reader.ReadElementString, 0D)
-                Case Constantes.XMLTag.Data_h_Hoehe_m
+                Case Sprache.XmlDachzeichnung.Data_h_Hoehe_m
                     Me.m_h_Hoehe_m = Helper.XML.XMLStringToDecimal(p_reader.ReadElementString, 0D)
                 ' Tags not handled here go to the base class.
                 Case Else
@@ -51,12 +51,12 @@ Namespace Data
             MyBase.WriteXml(p_writer)
 
             If True Then
-                p_writer.WriteElementString(Constantes.XMLTag.Data_a_Breite_m, XmlConvert.ToString(m_a_Breite_m))
-                p_writer.WriteElementString(Constantes.XMLTag.Data_d_Schraege_m, XmlConvert.ToString(m_d_Schraege_m))
+                p_writer.WriteElementString(Sprache.XmlDachzeichnung.Data_a_Breite_m, XmlConvert.ToString(m_a_Breite_m))
+                p_writer.WriteElementString(Sprache.XmlDachzeichnung.Data_d_Schraege_m, XmlConvert.ToString(m_d_Schraege_m))
 
             End If
 
-            p_writer.WriteElementString(Constantes.XMLTag.Data_h_Hoehe_m, XmlConvert.ToString(m_h_Hoehe_m))
+            p_writer.WriteElementString(Sprache.XmlDachzeichnung.Data_h_Hoehe_m, XmlConvert.ToString(m_h_Hoehe_m))
 
         End Sub
 
