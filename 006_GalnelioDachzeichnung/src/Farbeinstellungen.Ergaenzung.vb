@@ -1,25 +1,66 @@
-Imports Galnelio.Dachzeichnung.Controls
-
 Partial Class Farbeinstellungen
 
-    Public Property getFarbeDach As System.Drawing.Color
+    ' The drawing of the roof outline asks for its colours under these names; they are the
+    ' colours of the settings above.
 
-    Public Property getFarbeFlachdach As System.Drawing.Color
+    Public ReadOnly Property getFarbeDach As Color
+        Get
+            Return Me.ZiegelModulebene
+        End Get
+    End Property
 
-    Public Property getFarbeFassade As System.Drawing.Color
+    Public ReadOnly Property getFarbeDachLinie As Color
+        Get
+            Return Me.DachUmrahmung_Modulebene
+        End Get
+    End Property
 
-    Public Property getFarbeDachLinie As System.Drawing.Color
+    Public ReadOnly Property getFarbeFlachdach As Color
+        Get
+            Return Me.FlachdachOberflaeche
+        End Get
+    End Property
 
-    Public Property getFarbeFlachdachLinie As System.Drawing.Color
+    Public ReadOnly Property getFarbeFlachdachLinie As Color
+        Get
+            Return Me.FlachdachUmrahmung
+        End Get
+    End Property
 
-    Public Property getFarbeFassadeLinie As System.Drawing.Color
+    Public ReadOnly Property getFarbeFassade As Color
+        Get
+            Return Me.FassadeOberflaeche
+        End Get
+    End Property
 
-    Public Property getFarbeDachkonstruktion As System.Drawing.Color
+    Public ReadOnly Property getFarbeFassadeLinie As Color
+        Get
+            Return Me.FassadeUmrandung
+        End Get
+    End Property
 
-    Public Property getFarbePV As System.Drawing.Color
+    Public ReadOnly Property getFarbeDachkonstruktion As Color
+        Get
+            Return Me.DachkonstruktionUnselektiert
+        End Get
+    End Property
 
-    Public Property getFarbePVLinie As Object
+    Public ReadOnly Property getFarbePV As Color
+        Get
+            Return Me.ModulDuennschicht
+        End Get
+    End Property
 
-    Public Property getFarbeDachobjekt As System.Drawing.Color
+    Public ReadOnly Property getFarbePVLinie As Color
+        Get
+            Return Me.ModulumrahmungUnselektiert
+        End Get
+    End Property
+
+    Public ReadOnly Property getFarbeDachobjekt As Color
+        Get
+            Return Me.UmrahmungStoerobjekt
+        End Get
+    End Property
 
 End Class

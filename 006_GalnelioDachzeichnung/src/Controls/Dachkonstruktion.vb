@@ -409,7 +409,7 @@ Namespace Controls
         End Function
 
         Private Sub Dachkonstruktion_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim modulfeld As Galnelio.Typ.ModulField
+            Dim modulfeld As ModulField
             Dim modulfeldId As Integer
 
             If Me.parentRoofElemente Is Nothing Then Exit Sub

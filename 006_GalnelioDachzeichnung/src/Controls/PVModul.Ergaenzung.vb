@@ -62,13 +62,13 @@ Partial Class PVModul
 
     Public Property textColor As System.Drawing.Color
 
-    Public Property colorBsp As Object
+    Public Property colorBsp As Color
 
     Public Function isStrangElement() As Boolean
         Return Nothing
     End Function
 
-    Public Property colorStrangFirstPdf As Object
+    Public Property colorStrangFirstPdf As Color
 
     Public Property bgColorStrangNotSet As System.Drawing.Brush
 

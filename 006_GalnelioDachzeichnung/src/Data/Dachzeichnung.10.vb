@@ -252,7 +252,7 @@ Partial Public Class Dachzeichnung
     ''' </summary>
     Private Function getListePVModuleMitFehlern() As List(Of PVModul)
         Dim returnList As List(Of PVModul) = Nothing
-        For Each modul As Galnelio.Dachzeichnung.PVModul In Me.ListePVModule
+        For Each modul As PVModul In Me.ListePVModule
             If modul.HasError Then
                 If returnList Is Nothing Then
                     returnList = New List(Of PVModul)
@@ -269,7 +269,7 @@ Partial Public Class Dachzeichnung
     ''' </summary>
     Private Function getListePVModuleMitFehlernHoch() As List(Of PVModul)
         Dim returnList As New List(Of PVModul)
-        For Each modul As Galnelio.Dachzeichnung.PVModul In Me.ListePVModule
+        For Each modul As PVModul In Me.ListePVModule
             If modul.Hochkant AndAlso modul.HasError Then
                 returnList.Add(modul)
             End If
@@ -279,7 +279,7 @@ Partial Public Class Dachzeichnung
 
     Private Function getListePVModuleMitFehlernQuer() As List(Of PVModul)
         Dim returnList As New List(Of PVModul)
-        For Each modul As Galnelio.Dachzeichnung.PVModul In Me.ListePVModule
+        For Each modul As PVModul In Me.ListePVModule
             If Not modul.Hochkant AndAlso modul.HasError Then
                 returnList.Add(modul)
             End If

@@ -165,13 +165,12 @@ Partial Public Class Dachzeichnung
         m_writeToXml(p_writer, "Dachparallel", m_Dachparallel.ToString)
 
         ' Modultyp
-        If Not (IsNothing(Modultyp)) Then
-            ' Unlike the other single objects, the module type sits under the generic name Item
-            ' rather than a named element. Its concrete type name again comes first. Changing the
-            ' element name or its position changes the file layout.
-            p_writer.WriteStartElement("Item")
-            p_writer.WriteElementString("Type", Modultyp.GetType.AssemblyQualifiedName)
-            Modultyp.WriteXml(p_writer)
+        If Not (IsNothing(m_PVModul)) Then
+            ' The module type sits under PVModul with its concrete type name as the Type
+            ' attribute, as ReadXml reads it back.
+            p_writer.WriteStartElement("PVModul")
+            p_writer.WriteAttributeString("Type", m_PVModul.GetType.AssemblyQualifiedName)
+            m_PVModul.WriteXml(p_writer)
             p_writer.WriteEndElement()
         End If
 
@@ -342,7 +341,7 @@ Partial Public Class Dachzeichnung
         End If
 
         ' Groesse des Buegels
-        If Not (IsNothing(m_Buegel)) AndAlso m_Buegel.Length > 0 Then
+        If Not (IsNothing(m_Buegel)) AndAlso m_Buegel.Count > 0 Then
 
             ' Root
             p_writer.WriteStartElement("ListeGroesseBuegel")

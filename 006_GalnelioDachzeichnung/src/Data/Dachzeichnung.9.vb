@@ -116,7 +116,7 @@ Namespace Data
     ''' Grund: Das Ursprungsdach wird aus Minimalkoordinaten erzeugt, welche immer Drehwinkel=0° besitzen.
     ''' </summary>
     Public Overridable Function getModulAusrichtung() As Integer
-      Return ModulAusrichtungen_srvc_.basisModulAusrichtung
+      Return Me.Ausrichtung_grad
     End Function
 
     ''' <summary>
@@ -126,14 +126,14 @@ Namespace Data
       Dim rtn As Integer
       ' Without a module only the roof tilt is returned, whatever the flag says.
       If PVModul Is Nothing Then
-        rtn = Ausrichtung_srvc_.Neigung
+        rtn = Me.DachNeigung_grad
       Else
         If p_NurModulNeigungZurueckGeben Then
           rtn = CInt(PVModul.Modulneigung_grad)
         Else
           ' CInt rounds half to even, so a roof tilt of 30 plus a module tilt of 12.5 gives 42,
           ' and 31 plus 12.5 gives 44.
-          rtn = CInt(CDec(Ausrichtung_srvc_.Neigung) + CDec(PVModul.Modulneigung_grad))
+          rtn = CInt(CDec(Me.DachNeigung_grad) + CDec(PVModul.Modulneigung_grad))
         End If
       End If
       Return rtn

@@ -60,7 +60,7 @@ Partial Class Dachzeichnung
 
     Public Property ModulNeigung_Grad As Object
 
-    Public Property BaseModulAbmessung_m As Object
+    Public Property BaseModulAbmessung_m As SizeF
 
     Public Property RandLinks As Object
 
@@ -74,14 +74,14 @@ Partial Class Dachzeichnung
 
     Public Property Farbe As Integer
 
-    Public Property Dachflaeche As Object
+    Public Property Dachflaeche As SizeF
 
-    Public Sub m_writeToXml(ByVal p1 As System.Xml.XmlWriter, ByVal p2 As String, ByVal p3 As String)
+    ''' <summary>Writes one value of the drawing as an element of that name.</summary>
+    Public Sub m_writeToXml(ByVal p_writer As System.Xml.XmlWriter, ByVal p_Name As String, ByVal p_Wert As String)
+        p_writer.WriteElementString(p_Name, p_Wert)
     End Sub
 
     Public Property Dachflaeche_m2 As Object
-
-    Public Property Modultyp As Object
 
     Public Property Standort As Object
 
