@@ -53,7 +53,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property Left_cm As Single
+        Public ReadOnly Property Left_cm As Single Implements IGeneratorEinheit.Left_cm
             Get
                 ' With no modules, Single.MaxValue is returned unchanged, which also leaves
                 ' Width_cm and Height_cm meaningless.
@@ -78,7 +78,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property Right_cm As Single
+        Public ReadOnly Property Right_cm As Single Implements IGeneratorEinheit.Right_cm
             Get
                 Dim right As Single = Single.MinValue
                 For Each m As PVModul In m_pvmodule
@@ -88,7 +88,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property Top_cm As Single
+        Public ReadOnly Property Top_cm As Single Implements IGeneratorEinheit.Top_cm
             Get
                 Dim top As Single = Single.MaxValue
                 For Each m As PVModul In m_pvmodule

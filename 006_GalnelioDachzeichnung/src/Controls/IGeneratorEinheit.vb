@@ -6,6 +6,9 @@ Namespace Controls
     Public Interface IGeneratorEinheit
         ReadOnly Property PV_Module As IList(Of PVModul)
         ReadOnly Property ZusammengehoerigeElemente As IList(Of IList(Of PVModul))
+        ReadOnly Property Left_cm As Single
+        ReadOnly Property Right_cm As Single
+        ReadOnly Property Top_cm As Single
         ReadOnly Property Height_cm As Single
         ReadOnly Property Width_cm As Single
         ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()

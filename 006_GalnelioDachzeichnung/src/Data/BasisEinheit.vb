@@ -41,14 +41,14 @@ Namespace Data
             Me.New(-1, Nothing, Nothing)
         End Sub
 
-        Public ReadOnly Property ID As Integer
+        Public ReadOnly Property ID As Integer Implements IGeneratoreinheit.ID
             Get
                 Return m_ID
             End Get
         End Property
 
         ' Enthaltene PV-Elemente
-        Public Property PV_Module As IList(Of PVModul)
+        Public Property PV_Module As IList(Of PVModul) Implements IGeneratoreinheit.PV_Module
             Get
                 ' Created on first access, so the getter never returns Nothing, even after Nothing
                 ' was set.

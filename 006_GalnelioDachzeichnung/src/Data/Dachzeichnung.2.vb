@@ -344,15 +344,15 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                    ' Links modules to generator units by matching PV_Generator_ID. The module
+                    ' Links modules to generator units by matching the unit ID. The module
                     ' list must already be read, so ListePVModule has to come before this element
                     ' in the file. Each match is linked both ways: the module gets the unit, and
                     ' the unit's PV_Module collection gets the module. A module whose ID matches
                     ' no unit keeps its previous Generatoreinheit.
                     For Each l_SolarGenEinheitUni As IGeneratoreinheit In ListePvGeneratorEinheiten
                         For Each l_newPVModule2 In m_listePVModule
-                            If l_newPVModule2.PV_Generator_ID = l_SolarGenEinheitUni.PV_Generator_ID Then
-                                l_newPVModule2.Generatoreinheit = l_SolarGenEinheitUni
+                            If l_newPVModule2.ID_PvGeneratorEinheit = l_SolarGenEinheitUni.ID Then
+                                l_newPVModule2.PvGeneratorEinheit = l_SolarGenEinheitUni
                                 l_SolarGenEinheitUni.PV_Module.Add(l_newPVModule2)
                             End If
                         Next

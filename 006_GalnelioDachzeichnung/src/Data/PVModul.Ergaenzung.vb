@@ -4,10 +4,6 @@ Namespace Data
 
 Partial Class PVModul
 
-    Public Property PV_Generator_ID As Object
-
-    Public Property Generatoreinheit As Global.Galnelio.Dachzeichnung.Data.IGeneratoreinheit
-
     Public Property X As Object
 
     Public Property SpannungssystemAnzahlSerielleModule As Object
