@@ -187,7 +187,7 @@ Partial Public Class RoofElemente
             ' Version
             pvModule.Version = pvModulticket.Version
 
-            pvModule.setModulTyp = pvModulticket.Type
+            pvModule.setModulTyp = pvModulticket.GetType()
 
         Next
 

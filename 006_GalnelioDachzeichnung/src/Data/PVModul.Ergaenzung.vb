@@ -4,6 +4,9 @@ Namespace Data
 
 Partial Class PVModul
 
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
+
     Public Property X As Object
 
     Public Property SpannungssystemAnzahlSerielleModule As Object
@@ -54,8 +57,6 @@ Partial Class PVModul
     Public Property PVModulID As Object
 
     Public Property Version As Object
-
-    Public Property Type As Object
 
 End Class
 

@@ -189,7 +189,7 @@ Namespace Data
                     Case c_XML_ATTRIBUT_TYP
                         Me.m_IDAnschlussDose = XmlConvert.ToInt32(p_reader.ReadElementString)
 
-                    Case Strangverschaltung.IWechselrichter.XML_TYPENNAME
+                    Case c_XML_ELEMENT_WECHSELRICHTER
                         ' GetAttribute yields Nothing when the attribute is missing, and
                         ' Type.GetType yields Nothing for a name it cannot resolve; both cases
                         ' fail the check below and the element is skipped.
@@ -205,7 +205,7 @@ Namespace Data
                             CType(Me.Wechselrichter, Xml.Serialization.IXmlSerializable).ReadXml(p_reader)
                         End If
 
-                    Case Statik.IBallastierung.cXML_TYPENNAME
+                    Case c_XML_ELEMENT_BALLASTIERUNG
                         l_SubClass2 = Type.GetType(p_reader.GetAttribute(c_XML_ATTRIBUT_TYP))
 
                         If Not IstZulaessigerTyp(l_SubClass2, GetType(Galnelio.Interface.Statik.IBallastierung)) Then
@@ -216,7 +216,7 @@ Namespace Data
                         End If
 
 
-                    Case Statik.IBallastierung.cXML_ELEMENT2ndBALLASTIERUNG
+                    Case c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT
                         l_SubClass3 = Type.GetType(p_reader.GetAttribute(c_XML_ATTRIBUT_TYP))
 
                         If Not IstZulaessigerTyp(l_SubClass3, GetType(Galnelio.Interface.Statik.IBallastierung)) Then
@@ -273,7 +273,7 @@ Namespace Data
                 .WriteElementString(c_XML_VERLAENGERNMOEGLICH, Galnelio.Helper.Enum.getEnumName(GetType(VerlaengerungsMoeglichkeiten), Me.VerlaengernMoeglich))
 
                 If Not Me.Wechselrichter Is Nothing Then
-                    p_writer.WriteStartElement(Strangverschaltung.IWechselrichter.XML_TYPENNAME)
+                    p_writer.WriteStartElement(c_XML_ELEMENT_WECHSELRICHTER)
                     ' This yields the runtime type of the instance, not the interface type, so
                     ' subclasses keep their own type on load.
                     l_Type = Type.GetTypeFromHandle(Type.GetTypeHandle(Me.Wechselrichter))
@@ -293,7 +293,7 @@ Namespace Data
                 ' Each ballast object is written only when present, so on load the property stays
                 ' Nothing when its element is absent.
                 If Not Me.Ballastierung Is Nothing Then
-                    p_writer.WriteStartElement(Statik.IBallastierung.cXML_TYPENNAME)
+                    p_writer.WriteStartElement(c_XML_ELEMENT_BALLASTIERUNG)
                     l_Type3 = Type.GetTypeFromHandle(Type.GetTypeHandle(Me.Ballastierung))
                     p_writer.WriteAttributeString(c_XML_ATTRIBUT_TYP, l_Type3.AssemblyQualifiedName)
                     CType(Me.Ballastierung, Xml.Serialization.IXmlSerializable).WriteXml(p_writer)
@@ -301,7 +301,7 @@ Namespace Data
                 End If
 
                 If Not Me.BallastierungZweiterWert Is Nothing Then
-                    p_writer.WriteStartElement(Statik.IBallastierung.cXML_ELEMENT2ndBALLASTIERUNG)
+                    p_writer.WriteStartElement(c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT)
                     l_Type2 = Type.GetTypeFromHandle(Type.GetTypeHandle(Me.BallastierungZweiterWert))
                     p_writer.WriteAttributeString(c_XML_ATTRIBUT_TYP, l_Type2.AssemblyQualifiedName)
                     CType(Me.BallastierungZweiterWert, Xml.Serialization.IXmlSerializable).WriteXml(p_writer)

@@ -32,23 +32,20 @@ Public Class Strangverschaltung
             Do Until reader.LocalName = rootName And reader.NodeType = Xml.XmlNodeType.EndElement
                 If (reader.NodeType = Xml.XmlNodeType.Element) Then
                     mainName = reader.LocalName
-                    ' Element names come from the language lookup, so reading only matches files
+                    ' Element names come from Sprache.XmlDachzeichnung, so reading only matches files
                     ' written with the same element names.
-                    If (mainName = Language.Language.GetInstance.ElementName. _
-                        StringKey(Constants.LanguageStrangverschaltungModulID)) Then
+                    If (mainName = Sprache.XmlDachzeichnung.StrangverschaltungModulID) Then
                         ' The two reads step off the wrapper element before the helper reads the
                         ' list. The helper must leave the reader after the list so the loop sees
                         ' the next sibling or the root end element.
                         reader.Read()
                         reader.Read()
                         m_ModulID = Helper.XML.ReadListFromXML(Of Integer)(reader)
-                    ElseIf (mainName = Language.Language.GetInstance.ElementName. _
-                        StringKey(Constants.LanguageStrangverschaltungStrangIndex)) Then
+                    ElseIf (mainName = Sprache.XmlDachzeichnung.StrangverschaltungStrangIndex) Then
                         reader.Read()
                         reader.Read()
                         m_StrangID = Helper.XML.ReadListFromXML(Of Integer)(reader)
-                    ElseIf (mainName = Language.Language.GetInstance.ElementName. _
-                        StringKey(Constants.LanguageStrangverschaltungStrangFarbe)) Then
+                    ElseIf (mainName = Sprache.XmlDachzeichnung.StrangverschaltungStrangFarbe) Then
                         reader.Read()
                         reader.Read()
                         m_StrangFarbe = Helper.XML.ReadListFromXML(Of Drawing.Color)(reader)
@@ -69,20 +66,17 @@ Public Class Strangverschaltung
         ' A list that is Nothing or empty writes no element, so after reading back that field
         ' stays at its previous value, which is Nothing for a new object.
         If (Me.m_ModulID IsNot Nothing AndAlso Me.m_ModulID.Count > 0) Then
-            writer.WriteStartElement(Language.Language.GetInstance.ElementName. _
-                StringKey(Constants.LanguageStrangverschaltungModulID))
+            writer.WriteStartElement(Sprache.XmlDachzeichnung.StrangverschaltungModulID)
             Helper.XML.WriteListToXML(Of Integer)(writer, Me.m_ModulID)
             writer.WriteEndElement()
         End If
         If (Me.m_StrangID IsNot Nothing AndAlso Me.m_StrangID.Count > 0) Then
-            writer.WriteStartElement(Language.Language.GetInstance.ElementName. _
-                StringKey(Constants.LanguageStrangverschaltungStrangIndex))
+            writer.WriteStartElement(Sprache.XmlDachzeichnung.StrangverschaltungStrangIndex)
             Helper.XML.WriteListToXML(Of Integer)(writer, Me.m_StrangID)
             writer.WriteEndElement()
         End If
         If (Me.m_StrangFarbe IsNot Nothing AndAlso Me.m_StrangFarbe.Count > 0) Then
-            writer.WriteStartElement(Language.Language.GetInstance.ElementName. _
-                StringKey(Constants.LanguageStrangverschaltungStrangFarbe))
+            writer.WriteStartElement(Sprache.XmlDachzeichnung.StrangverschaltungStrangFarbe)
             Helper.XML.WriteListToXML(Of Drawing.Color)(writer, Me.m_StrangFarbe)
             writer.WriteEndElement()
         End If

@@ -13,6 +13,9 @@ Namespace Global.Galnelio.Sprache
         Public Const Data_a_Breite_m As String = "a_Breite_m"
         Public Const Data_d_Schraege_m As String = "d_Schraege_m"
         Public Const Data_h_Hoehe_m As String = "h_Hoehe_m"
+        Public Const StrangverschaltungModulID As String = "ModulID"
+        Public Const StrangverschaltungStrangIndex As String = "StrangIndex"
+        Public Const StrangverschaltungStrangFarbe As String = "StrangFarbe"
     End Class
 
 End Namespace
