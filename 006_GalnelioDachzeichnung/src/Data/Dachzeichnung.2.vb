@@ -792,8 +792,7 @@ Namespace Data
                 Case "AbstandVertikalStartpunkt_cm"
                     m_AbstandVertikalStartpunkt_cm = CSng(p_reader.ReadElementContentAsString())
                 Case "StartPositionZiegelRaster"
-                    m_StartPositionZiegelRaster = New Galnelio.Dachzeichnung.Typ.StartPosition
-                    m_StartPositionZiegelRaster.ReadXml(p_reader)
+                    m_StartPositionZiegelRaster = CType([Enum].Parse(GetType(Galnelio.Dachzeichnung.Typ.StartPosition), p_reader.ReadElementContentAsString()), Galnelio.Dachzeichnung.Typ.StartPosition)
 
                 Case Else
                     ' The element is left unconsumed so the caller can decide how to handle it.

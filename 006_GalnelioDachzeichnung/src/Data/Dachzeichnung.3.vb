@@ -422,9 +422,7 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_StartPositionZiegelRaster)) Then
             ' The tile grid start position is written last, after the scalar tile and start point
             ' values.
-            p_writer.WriteStartElement("StartPositionZiegelRaster")
-            m_StartPositionZiegelRaster.WriteXml(p_writer)
-            p_writer.WriteEndElement()
+            p_writer.WriteElementString("StartPositionZiegelRaster", m_StartPositionZiegelRaster.ToString())
         End If
 
     End Sub

@@ -42,9 +42,22 @@ Partial Class Dachzeichnung
 
     Public Property Dachkonstruktionsart As Global.Galnelio.Typ.Dachkonstruktion
 
-    Public Function LoadExension(ByVal p1 As System.Xml.XmlReader) As Boolean
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' Copy through the drawing's own XML, so the copy shares no list or object with the original.
+    ''' </summary>
+    Public Sub New(ByVal p_Dachzeichnung As Dachzeichnung)
+        Me.New()
+        Dim text As New System.Text.StringBuilder()
+        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text)
+            writer.WriteStartElement("Dachzeichnung")
+            p_Dachzeichnung.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(text.ToString()))
+            reader.MoveToContent()
+            Me.ReadXml(reader)
+        End Using
+    End Sub
 
     Public Property Hoehe_m As Object
 

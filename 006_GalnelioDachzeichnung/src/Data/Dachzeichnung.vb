@@ -305,11 +305,11 @@ Namespace Data
                 ' wrote the element under.
                 Do Until reader.Name = strElement And reader.NodeType = XmlNodeType.EndElement
                     If reader.NodeType = XmlNodeType.Element Then
-                        ' LoadExension returning True means it has already moved the reader past
+                        ' ReadXmlSelect returning True means it has already moved the reader past
                         ' what it handled, so reading again here would skip the next node. On
                         ' False only the start tag is stepped over, so the children of an
                         ' unhandled element are still visited one by one by this loop.
-                        If Me.LoadExension(reader) = True Then Continue Do
+                        If Me.ReadXmlSelect(reader) = True Then Continue Do
                         reader.Read()
                     Else
                         ' Read returns False at the end of the input. Reading then stops without
