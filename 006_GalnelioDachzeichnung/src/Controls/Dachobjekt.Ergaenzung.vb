@@ -4,6 +4,46 @@ Namespace Controls
 
 Partial Class Dachobjekt
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' A control that stands for the given roof obstacle data (the dormer edges use it for
+        ''' shading).
+        ''' </summary>
+        Public Sub New(ByVal p_Data As Galnelio.Dachzeichnung.Data.Dachobjekt)
+            MyBase.New()
+            m_Data = p_Data
+            If p_Data IsNot Nothing Then
+                Me.ID = p_Data.ID
+                Me.Name = p_Data.Name
+                m_Bild = p_Data.Bild
+                m_BildAnzeigen = p_Data.BildAnzeigen
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' The obstacle drawn on p_roofElemente: its corners (m) become cm, and scaleObject lays
+        ''' them onto the drawing with the given factors and offsets.
+        ''' </summary>
+        Public Sub New(ByVal p_roofElemente As RoofElemente, ByVal p_Data As Galnelio.Dachzeichnung.Data.Dachobjekt, _
+                       ByVal p_factorX As Single, ByVal p_factorY As Single, ByVal p_offsetX As Single, ByVal p_offsetY As Single, _
+                       ByVal p_StartX_cm As Single, ByVal p_StartY_cm As Single)
+            Me.New(p_Data)
+            Me.parentRoofElemente = p_roofElemente
+            m_StartX_cm = p_StartX_cm
+            m_StartY_cm = p_StartY_cm
+            If p_Data IsNot Nothing Then
+                Dim punkte As New List(Of PointF)
+                For Each pt As PointF In p_Data.ListeEckpunkteVonLinksUnten_m
+                    punkte.Add(New PointF(pt.X * 100, pt.Y * 100))
+                Next
+                m_PointsInCM = punkte.ToArray()
+            End If
+            Me.scaleObject(p_factorX, p_factorY, p_offsetX, p_offsetY)
+        End Sub
+
     Public Property Marking As Boolean
 
     Public Function GetRealRegion(Optional ByVal p1 As Single = Nothing, Optional ByVal p2 As Single = Nothing) As System.Drawing.Region
