@@ -4,6 +4,64 @@ Namespace Controls
 
 Partial Class PVModul
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' A module on p_Parent. p_Groesse is its drawn size (a Size; other values leave the size
+    ''' to be set later), the strang values start unassigned (-1, no inverter) until the string
+    ''' wiring sets them.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Groesse As Object, ByVal p_AddModul As delegateAddModulNachReferenzModul, _
+                   ByVal p_Hochkant As Object, ByVal p_StrangNummerFortlaufend As Object, ByVal p_StrangColor As Object, _
+                   ByVal p_StrangNummerWR As Object, ByVal p_Wechselrichter As Object, ByVal p_WRNummer As Object, _
+                   ByVal p_HoeheZ_m As Decimal, ByVal p_Modultyp As Object, ByVal p_Ausrichtung As Object)
+        MyBase.New()
+        Me.parentRoofElemente = p_Parent
+        m_delegateAddModulNachReferenzModul = p_AddModul
+        If TypeOf p_Groesse Is Size Then Me.Size = DirectCast(p_Groesse, Size)
+        If TypeOf p_Hochkant Is Boolean Then m_Hochkant = CBool(p_Hochkant)
+        If IsNumeric(p_StrangNummerFortlaufend) Then m_StrangNummerFortlaufend = CInt(p_StrangNummerFortlaufend)
+        If IsNumeric(p_StrangColor) Then m_StrangColor = CInt(p_StrangColor)
+        If IsNumeric(p_StrangNummerWR) Then m_StrangNummerWR = CInt(p_StrangNummerWR)
+        m_Wechselrichter = TryCast(p_Wechselrichter, Galnelio.Interface.Strangverschaltung.IWechselrichter)
+        If IsNumeric(p_WRNummer) Then m_WRNummer = CInt(p_WRNummer)
+        m_HoeheZ_m = p_HoeheZ_m
+        Me.ModulTyp = p_Modultyp
+        Me.Modulausrichtung = p_Ausrichtung
+    End Sub
+
+    ''' <summary>
+    ''' A module laid out from its normal (portrait) size in cm at the given location.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Bild As Object, ByVal p_AddModul As delegateAddModulNachReferenzModul, _
+                   ByVal p_GroesseNormalHochkant_cm As Object, ByVal p_Location As Object, ByVal p_Abstand As Object, _
+                   ByVal p_LocationNormal_px As Object, ByVal p_Hochkant As Boolean, _
+                   ByVal p_StrangNummerFortlaufend As Integer, ByVal p_StrangColor As Integer, ByVal p_StrangNummerWR As Integer, _
+                   ByVal p_Wechselrichter As Galnelio.Interface.Strangverschaltung.IWechselrichter, ByVal p_WRNummer As Integer, _
+                   ByVal p_HoeheZ_m As Decimal, ByVal p_Modultyp As Object, ByVal p_Ausrichtung As Object)
+        Me.New(p_Parent, Nothing, p_AddModul, p_Hochkant, p_StrangNummerFortlaufend, p_StrangColor, p_StrangNummerWR, _
+               p_Wechselrichter, p_WRNummer, p_HoeheZ_m, p_Modultyp, p_Ausrichtung)
+        If TypeOf p_Bild Is Image Then Me.BackgroundImage = DirectCast(p_Bild, Image)
+        If TypeOf p_GroesseNormalHochkant_cm Is SizeF Then Me.Size_cm = DirectCast(p_GroesseNormalHochkant_cm, SizeF)
+        If TypeOf p_Location Is Point Then Me.Location = DirectCast(p_Location, Point)
+        If TypeOf p_Abstand Is Size Then m_Modulabstand_mm = DirectCast(p_Abstand, Size)
+        If TypeOf p_LocationNormal_px Is Point Then Me.positionInPixel = DirectCast(p_LocationNormal_px, Point)
+    End Sub
+
+    ''' <summary>
+    ''' A module placed by the automatic layout at p_PositionInMM with the given vertical spacing.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Hochkant As Boolean, ByVal p_VertikalAbstand_mm As Decimal, _
+                   ByVal p_PositionInMM As Point, ByVal p_ExterneBerechnung As Object)
+        MyBase.New()
+        Me.parentRoofElemente = p_Parent
+        m_Hochkant = p_Hochkant
+        m_Modulabstand_mm = New Size(m_Modulabstand_mm.Width, CInt(p_VertikalAbstand_mm))
+        m_PositionInMM = p_PositionInMM
+    End Sub
+
     Public Property ModulID As Integer
 
     Public Function ShiftTasteGedrueckt() As Boolean
@@ -247,7 +305,7 @@ Partial Class PVModul
 
     Public Property AnschlussDoseID As Integer
 
-    Public Property ModulTyp As Boolean
+    Public Property ModulTyp As Object
 
     Public Property getRechteck As Object
 
