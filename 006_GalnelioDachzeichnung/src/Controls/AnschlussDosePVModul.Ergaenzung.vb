@@ -4,6 +4,20 @@ Namespace Controls
 
 Partial Class AnschlussDosePVModul
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>A connection box at p_PositionInMM with the size p_SizeInMM.</summary>
+        Public Sub New(ByVal p_PositionInMM As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_SizeInMM As Object, _
+                       ByVal p_Hochkant As Boolean)
+            MyBase.New()
+            Me.parentRoofElemente = p_Parent
+            m_PositionInMM = New Point(CInt(p_PositionInMM.X), CInt(p_PositionInMM.Y))
+            If TypeOf p_SizeInMM Is SizeF Then m_sizeInMM = DirectCast(p_SizeInMM, SizeF)
+            m_ModulMontageHochkant = p_Hochkant
+        End Sub
+
     Public Property ModulPosition As System.Drawing.Point
 
     Public Property PositionPlusPol As System.Drawing.PointF

@@ -4,6 +4,26 @@ Namespace Controls
 
 Partial Class Dachkonstruktion
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' A rafter, batten or sheet drawn on p_Parent at p_Position_cm with the size p_Size_cm; p_Massstab
+        ''' is the drawing scale it is laid out with.
+        ''' </summary>
+        Public Sub New(ByVal p_ID As Integer, ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, _
+                       ByVal p_Size_cm As SizeF, Optional ByVal p_Art As Object = Nothing)
+            MyBase.New()
+            Me.ID = p_ID
+            Me.parentRoofElemente = p_Parent
+            m_Position_cm = p_Position_cm
+            m_DachkonstruktionsSize_cm = p_Size_cm
+            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
+            Me.Size_cm = p_Size_cm
+            If TypeOf p_Art Is Galnelio.Typ.Dachkonstruktion Then m_ArtDerDachkonstruktion = DirectCast(p_Art, Galnelio.Typ.Dachkonstruktion)
+        End Sub
+
     Public Property GetRealPosition As System.Drawing.Point()
 
     Public Shared Property SPARRENDACH As Global.Galnelio.Typ.Dachkonstruktion

@@ -4,6 +4,20 @@ Namespace Controls
 
 Partial Class RafterPoint
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>A roof hook at p_Position_cm; p_Size is its drawn width.</summary>
+        Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_ID As Integer, ByVal p_Size As Integer)
+            MyBase.New()
+            Me.parentRoofElemente = p_Parent
+            Me.ID = p_ID
+            m_Size = p_Size
+            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
+            Me.Size_cm = New SizeF(p_Size, p_Size)
+        End Sub
+
     Public Sub initEntsprechendKontextMenü()
     End Sub
 

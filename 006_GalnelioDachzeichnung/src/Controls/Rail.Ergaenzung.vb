@@ -4,6 +4,21 @@ Namespace Controls
 
 Partial Class Rail
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_Size_cm As SizeF, _
+                       ByVal p_ModulfeldIDList As Object, ByVal p_Art As Object)
+            MyBase.New()
+            Me.parentRoofElemente = p_Parent
+            m_positionInCM = p_Position_cm
+            m_Size = p_Size_cm
+            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
+            Me.Size_cm = p_Size_cm
+            If TypeOf p_Art Is enumArtDerSchiene Then m_ArtDerSchiene = DirectCast(p_Art, enumArtDerSchiene)
+        End Sub
+
     Public Sub initEntsprechendKontextMenu()
     End Sub
 
