@@ -42,9 +42,22 @@ Partial Class Dachzeichnung
 
     Public Property Dachkonstruktionsart As Global.Galnelio.Typ.Dachkonstruktion
 
-    Public Function LoadExension(ByVal p1 As System.Xml.XmlReader) As Boolean
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' Copy through the drawing's own XML, so the copy shares no list or object with the original.
+    ''' </summary>
+    Public Sub New(ByVal p_Dachzeichnung As Dachzeichnung)
+        Me.New()
+        Dim text As New System.Text.StringBuilder()
+        Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text)
+            writer.WriteStartElement("Dachzeichnung")
+            p_Dachzeichnung.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(text.ToString()))
+            reader.MoveToContent()
+            Me.ReadXml(reader)
+        End Using
+    End Sub
 
     Public Property Hoehe_m As Object
 
@@ -60,7 +73,7 @@ Partial Class Dachzeichnung
 
     Public Property ModulNeigung_Grad As Object
 
-    Public Property BaseModulAbmessung_m As Object
+    Public Property BaseModulAbmessung_m As SizeF
 
     Public Property RandLinks As Object
 
@@ -74,14 +87,14 @@ Partial Class Dachzeichnung
 
     Public Property Farbe As Integer
 
-    Public Property Dachflaeche As Object
+    Public Property Dachflaeche As SizeF
 
-    Public Sub m_writeToXml(ByVal p1 As System.Xml.XmlWriter, ByVal p2 As String, ByVal p3 As String)
+    ''' <summary>Writes one value of the drawing as an element of that name.</summary>
+    Public Sub m_writeToXml(ByVal p_writer As System.Xml.XmlWriter, ByVal p_Name As String, ByVal p_Wert As String)
+        p_writer.WriteElementString(p_Name, p_Wert)
     End Sub
 
     Public Property Dachflaeche_m2 As Object
-
-    Public Property Modultyp As Object
 
     Public Property Standort As Object
 
@@ -158,6 +171,14 @@ Partial Class Dachzeichnung
     Public Property Drehwinkel As Single
 
     Public Property Ausrichtung As Single
+
+    Public Property UnverschalteteModulanzahl As Integer
+
+    Public Property PfettenVertikal As Boolean
+
+    Public Property pvConfig As Object
+
+    Public Property istBlechdach As Boolean
 
 End Class
 

@@ -4,9 +4,8 @@ Namespace Data
 
 Partial Class PVModul
 
-    Public Property PV_Generator_ID As Object
-
-    Public Property Generatoreinheit As Global.Galnelio.Dachzeichnung.Data.IGeneratoreinheit
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
 
     Public Property X As Object
 
@@ -58,8 +57,6 @@ Partial Class PVModul
     Public Property PVModulID As Object
 
     Public Property Version As Object
-
-    Public Property Type As Object
 
 End Class
 
