@@ -24,12 +24,12 @@ Partial Public Class RoofElemente
                     If Me.m_ModulUnterMaus IsNot Nothing Then
                         'Modul zum Aufspannen
                         If Not m_ModulRasterAktiv Then
-                            Me.m_ModulUnterMaus.MouseMove(e)
+                            Me.m_ModulUnterMaus.RaiseMouseMove(e)
                         End If
                     ElseIf Me.m_DachobjektUnterMaus IsNot Nothing Then
                         'Dachobjekt zum Verschieben
                         If Not m_ModulRasterAktiv Then
-                            Me.m_DachobjektUnterMaus.MouseMove(e)
+                            Me.m_DachobjektUnterMaus.RaiseMouseMove(e)
                         End If
                     Else
                         ' The frame size is the signed offset from the mark start point: start
@@ -69,11 +69,11 @@ Partial Public Class RoofElemente
                     ' active.
                     If Me.m_ModulUnterMaus IsNot Nothing Then
                         'Modul zum Aufspannen
-                        Me.m_ModulUnterMaus.MouseMove(e)
+                        Me.m_ModulUnterMaus.RaiseMouseMove(e)
                     ElseIf Me.m_DachobjektUnterMaus IsNot Nothing Then
                         'Dachobjekt zum Verschieben
                         If Not m_ModulRasterAktiv Then
-                            Me.m_DachobjektUnterMaus.MouseMove(e)
+                            Me.m_DachobjektUnterMaus.RaiseMouseMove(e)
                         End If
                     Else
                         Dim hoehe As Integer = e.Y - m_MarkStartpoint.Y
@@ -89,7 +89,7 @@ Partial Public Class RoofElemente
                         Me.m_DachobjektUnterMaus = Nothing
                         If Not m_ModulRasterAktiv Then
                             If Me.m_DachobjektUnterMaus IsNot Nothing Then
-                                Me.m_DachobjektUnterMaus.MouseLeave(New EventArgs())
+                                Me.m_DachobjektUnterMaus.RaiseMouseLeave(New EventArgs())
                             End If
                             Me.m_DachobjektUnterMaus = Nothing
                             ' With more than one module selected, no single element is marked as
@@ -108,7 +108,7 @@ Partial Public Class RoofElemente
                         If Not m_ModulRasterAktiv Then
                             If Me.m_DachobjektUnterMaus IsNot Nothing Then
                                 If Not warDachobjekt Then
-                                    Me.m_DachobjektUnterMaus.MouseEnter(New EventArgs())
+                                    Me.m_DachobjektUnterMaus.RaiseMouseEnter(New EventArgs())
                                 End If
                                 Me.SetElementUnterMaus(Me.m_DachobjektUnterMaus)
                             Else
@@ -135,16 +135,16 @@ Partial Public Class RoofElemente
                     If Me.m_DachpunktUnterMaus IsNot Nothing Then
                         'verschieben eines Punktes
                         If Me.parentRoof.DachpunkteVerschiebbar Then
-                            Me.m_DachpunktUnterMaus.MouseMove(e)
+                            Me.m_DachpunktUnterMaus.RaiseMouseMove(e)
                         End If
                     ElseIf Me.m_DachhakenUnterMaus IsNot Nothing Then
                         'Sonderfall: Maus über Dachhaken (Verlängerungszone)
-                        Me.m_DachhakenUnterMaus.MouseMove(e)
+                        Me.m_DachhakenUnterMaus.RaiseMouseMove(e)
                     ElseIf Me.m_SchienenUnterMaus IsNot Nothing Then
                         'Schienenende
-                        Me.m_SchienenUnterMaus.MouseMove(e)
+                        Me.m_SchienenUnterMaus.RaiseMouseMove(e)
                     ElseIf Me.m_DachkonstruktionUnterMaus IsNot Nothing Then
-                        Me.m_DachkonstruktionUnterMaus.MouseMove(e)
+                        Me.m_DachkonstruktionUnterMaus.RaiseMouseMove(e)
                     End If
                 Else
                     If Me.parentRoof.DachpunkteVerschiebbar Then

@@ -25,9 +25,9 @@ Partial Public Class RoofElemente
         Select Case DachModus
             Case enumDachModus.ModulEbene
                 If Not m_ModulUnterMaus Is Nothing Then
-                    m_ModulUnterMaus.MouseUp(e)
+                    m_ModulUnterMaus.RaiseMouseUp(e)
                 ElseIf Not m_DachobjektUnterMaus Is Nothing Then
-                    m_DachobjektUnterMaus.MouseUp(e)
+                    m_DachobjektUnterMaus.RaiseMouseUp(e)
                 Else
                     m_MarkRechteck = GetMarkRectangle()
                     If Not m_MarkRechteck.IsEmpty Then
@@ -50,23 +50,23 @@ Partial Public Class RoofElemente
                 ' editable, so hooks, rails and structures beneath it get no MouseUp.
                 If Not m_DachpunktUnterMaus Is Nothing Then
                     If parentRoof.DachpunkteBearbeitbar Then
-                        m_DachpunktUnterMaus.MouseUp(e)
+                        m_DachpunktUnterMaus.RaiseMouseUp(e)
                     End If
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_DachhakenUnterMaus Is Nothing Then
-                    m_DachhakenUnterMaus.MouseUp(e)
+                    m_DachhakenUnterMaus.RaiseMouseUp(e)
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_SchienenUnterMaus Is Nothing Then
-                    m_SchienenUnterMaus.MouseUp(e)
+                    m_SchienenUnterMaus.RaiseMouseUp(e)
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_DachkonstruktionUnterMaus Is Nothing Then
-                    m_DachkonstruktionUnterMaus.MouseUp(e)
+                    m_DachkonstruktionUnterMaus.RaiseMouseUp(e)
                     Exit Sub
                 End If
 

@@ -103,7 +103,7 @@ Namespace Controls
             Try
                 ' Puts the origin at the module's bottom-left corner and converts mm to cm. For
                 ' example, LocationInMM (1200, 800) with height 1700 gives (120, 250).
-                parentRoofElemente.MoveCoordinatesystemTo(New PointF(Me.LocationInMM.X / 10, (Me.LocationInMM.Y + Me.sizeInMM.Height) / 10))
+                parentRoofElemente.MoveCoordinateToRealPosition(New PointF(Me.LocationInMM.X / 10, (Me.LocationInMM.Y + Me.sizeInMM.Height) / 10))
             Catch ex As Exception
             End Try
         End Sub
