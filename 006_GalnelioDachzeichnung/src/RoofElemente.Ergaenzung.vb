@@ -118,8 +118,6 @@ Partial Public Class RoofElemente
 
     Public Property BufferedGraphic As Object
 
-    Public Sub BuildContextMenuAnsicht(ByVal p1 As Object)
-    End Sub
 
     Public Sub BuildContextMenuDetailH(ByVal p1 As Object)
     End Sub
@@ -133,14 +131,10 @@ Partial Public Class RoofElemente
     Public Sub BuildContextMenuNeigung(ByVal p1 As Object)
     End Sub
 
-    Public Sub BuildContextMenuPunkt(ByVal p1 As Object)
-    End Sub
 
     Public Sub BuildContextMenuStoerObjektineinemFeld()
     End Sub
 
-    Public Sub BuildContextMenuStörobjekt(ByVal p1 As Object)
-    End Sub
 
     Public Sub BuildContextMenuVereinfacht(ByVal p1 As Object)
     End Sub
@@ -178,15 +172,11 @@ Partial Public Class RoofElemente
 
     Public Property DachHoehe_mm As Single
 
-    Public Sub DachInitialisieren()
-    End Sub
 
     Public Sub DachKonstruktionsreset()
     End Sub
 
-    Public Property DachKontextMenue As Object
 
-    Public Property DachKontextMenu As Object
 
     Public Property DachPfad As Drawing2D.GraphicsPath
 
@@ -441,8 +431,6 @@ Partial Public Class RoofElemente
 
     Public Property KontaktverbindungRect As RectangleF
 
-    Public Sub KontextmenueErstellen()
-    End Sub
 
     Public Property Koordinatenebene As Object
 
@@ -490,8 +478,6 @@ Partial Public Class RoofElemente
 
     Public Property MaxOffsetVerblechungY_cm As Single
 
-    Public Sub MenueEintraegeHinzufuegen()
-    End Sub
 
     Public Property Messung As Object
 
@@ -525,8 +511,6 @@ Partial Public Class RoofElemente
     Public Sub ModulbilderLaden()
     End Sub
 
-    Public Sub ModuleLaden()
-    End Sub
 
 
 
@@ -812,8 +796,6 @@ Partial Public Class RoofElemente
     Public Sub SpracheAnwenden(ByVal p1 As Object)
     End Sub
 
-    Public Sub SpracheSetzen()
-    End Sub
 
     Public Property SpurEbene As Object
 
@@ -2520,5 +2502,147 @@ Partial Public Class RoofElemente
     Public Function cm_pro_Pixel(ByVal p_Pixel As Single) As Single
         Return CSng(System.Math.Round(p_Pixel / Me.ScaleFactor, 1))
     End Function
+
+
+    ''' <summary>Legt die Listen aller Elemente der Zeichnung leer an.</summary>
+    Public Sub ModuleLaden()
+        Me.init_Listen()
+        m_listeQuerlattung = New List(Of Controls.Dachkonstruktion)
+        m_ListeVerblechungen = New List(Of Controls.Verblechung)
+        m_ListeBuegel = New List(Of Controls.Buegel)
+        m_listeAnschlussDosenPVModul = New List(Of Controls.AnschlussDosePVModul)
+        m_listeKabel = New List(Of Controls.Kabel)
+        m_ListeVonZusammenhaengendeModulfelder = New List(Of List(Of Integer))
+        m_sortDicVerteilungStrangverschaltung = New SortedDictionary(Of String, List(Of Controls.PVModul))
+        listeSelectiereAnschlussDosen = New List(Of Controls.AnschlussDosePVModul)
+        listeModuleFuerMehrfachTauschVonModulenInStrangverschaltung = New List(Of Controls.PVModul)
+        listeWRundStrangNummerGetauschteModuleStrangverschaltung = New List(Of String)
+        m_listSelektiertePVModuleDieKopiertWerdenSollen = New List(Of Controls.PVModul)
+        m_listeStrangverschaltungWechelrichterBezeichnungen = New List(Of BezeichnungWechselrichterUndStrang)
+        m_listeStrangverschaltungStrangBezeichnungen = New List(Of BezeichnungWechselrichterUndStrang)
+    End Sub
+
+    ''' <summary>Baut das Kontextmenue des Daches; die Bildebenen, an denen es haengt, werden vorher angelegt.</summary>
+    Public Sub KontextmenueErstellen()
+        If Me.PictureBoxDach Is Nothing Then Me.init_pictureBoxen()
+        Me.init_ContextMenu()
+    End Sub
+
+    Public Sub SpracheSetzen()
+        Me.setLanguage()
+    End Sub
+
+    ''' <summary>Fuegt die Eintraege fuer Module, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
+    Public Sub MenueEintraegeHinzufuegen()
+        Me.BuildContextMenuModule(m_ContextMenu)
+        Me.BuildContextMenuAuswahl(m_ContextMenu)
+        Me.BuildContextMenuDachkonstruktion(m_ContextMenu)
+        Me.BuildContextMenuZoom(m_ContextMenu)
+        Me.BuildContextMenuVerlauf(m_ContextMenu)
+        Me.buildContextMenuStrangverschaltung()
+    End Sub
+
+    ''' <summary>Stil, Tooltip und Bildebenen der Zeichenflaeche.</summary>
+    Public Sub DachInitialisieren()
+        Me.init_Style()
+        Me.init_ToolTipp()
+        If Me.PictureBoxDach Is Nothing Then Me.init_pictureBoxen()
+    End Sub
+
+    ''' <summary>Das Kontextmenue des Daches.</summary>
+    Public ReadOnly Property DachKontextMenue As ContextMenu
+        Get
+            Return m_ContextMenu
+        End Get
+    End Property
+
+    Public ReadOnly Property DachKontextMenu As ContextMenu
+        Get
+            Return m_ContextMenu
+        End Get
+    End Property
+
+    Private Shared Function NeuerEintrag(ByVal p_Name As String) As Galnelio.Zeichnung.Controls.Menue.MenuItem
+        Dim eintrag As New Galnelio.Zeichnung.Controls.Menue.MenuItem()
+        eintrag.Name = p_Name
+        eintrag.Text = Galnelio.Sprache.Sprache.getText(p_Name)
+        Return eintrag
+    End Function
+
+    ''' <summary>
+    ''' Ansicht-Menue: Einteilung, Koordinaten, Raster und Ziegelraster ein- und ausblenden, dazu
+    ''' die Ebenen (Module, Gestellsystem, Seitenansicht, Strangverschaltung, Verkabelung).
+    ''' </summary>
+    Private Sub BuildContextMenuAnsicht(ByVal p_ContextMenu As ContextMenu)
+        ansichtItem = NeuerEintrag("ansichtItem")
+        showEinteilungItem = NeuerEintrag("showEinteilungItem")
+        hideEinteilungItem = NeuerEintrag("hideEinteilungItem")
+        showCoordinateItem = NeuerEintrag("showCoordinateItem")
+        HideCoordinateItem = NeuerEintrag("HideCoordinateItem")
+        showRasterItem = NeuerEintrag("showRasterItem")
+        hideRasterItem = NeuerEintrag("hideRasterItem")
+        showZiegelRasterItem = NeuerEintrag("showZiegelRasterItem")
+        hideZiegelRasterItem = NeuerEintrag("hideZiegelRasterItem")
+
+        AddHandler showEinteilungItem.Click, AddressOf Me.ShowEinteilung
+        AddHandler hideEinteilungItem.Click, AddressOf Me.HideEinteilung
+        AddHandler showCoordinateItem.Click, AddressOf Me.StartMessen
+        AddHandler HideCoordinateItem.Click, AddressOf Me.HideCoordinate
+        AddHandler showRasterItem.Click, AddressOf Me.ShowRaster
+        AddHandler hideRasterItem.Click, AddressOf Me.HideRaster
+        AddHandler showZiegelRasterItem.Click, AddressOf Me.ShowZiegelRaster
+        AddHandler hideZiegelRasterItem.Click, AddressOf Me.HideZiegelRaster
+
+        ansichtItem.MenuItems.Add(showEinteilungItem)
+        ansichtItem.MenuItems.Add(hideEinteilungItem)
+        ansichtItem.MenuItems.Add(showCoordinateItem)
+        ansichtItem.MenuItems.Add(HideCoordinateItem)
+        ansichtItem.MenuItems.Add(showRasterItem)
+        ansichtItem.MenuItems.Add(hideRasterItem)
+        ansichtItem.MenuItems.Add(showZiegelRasterItem)
+        ansichtItem.MenuItems.Add(hideZiegelRasterItem)
+
+        ebenenItem = NeuerEintrag("ebenenItem")
+        ansichtModulansichtItem = NeuerEintrag("ansichtModulansichtItem")
+        ansichtGesetellsystemItem = NeuerEintrag("ansichtGesetellsystemItem")
+        ansichtSeitenansichtItem = NeuerEintrag("ansichtSeitenansichtItem")
+        ansichtStrangverschaltungItem = NeuerEintrag("ansichtStrangverschaltungItem")
+        ansichtVerkabelungItem = NeuerEintrag("ansichtVerkabelungItem")
+
+        AddHandler ansichtModulansichtItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.ModulEbene
+        AddHandler ansichtGesetellsystemItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.GestellsystemEbene
+        AddHandler ansichtSeitenansichtItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.SeitenAnsicht
+        AddHandler ansichtStrangverschaltungItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.Strangverschaltung
+        AddHandler ansichtVerkabelungItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.StrangverschaltungVekabelungsEbene
+
+        ebenenItem.MenuItems.Add(ansichtModulansichtItem)
+        ebenenItem.MenuItems.Add(ansichtGesetellsystemItem)
+        ebenenItem.MenuItems.Add(ansichtSeitenansichtItem)
+        ebenenItem.MenuItems.Add(ansichtStrangverschaltungItem)
+        ebenenItem.MenuItems.Add(ansichtVerkabelungItem)
+        ansichtItem.MenuItems.Add(ebenenItem)
+
+        p_ContextMenu.MenuItems.Add(ansichtItem)
+    End Sub
+
+    ''' <summary>Eintraege zum Hinzufuegen und Loeschen eines Dachpunktes.</summary>
+    Private Sub BuildContextMenuPunkt(ByVal p_ContextMenu As ContextMenu)
+        Dim punktHinzufuegen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddRoofpointItem")
+        Dim punktLoeschen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeleteRoofpointItem")
+        AddHandler punktHinzufuegen.Click, AddressOf Me.AddRoofpointItem_Click
+        AddHandler punktLoeschen.Click, AddressOf Me.DeleteRoofpointItem_Click
+        p_ContextMenu.MenuItems.Add(punktHinzufuegen)
+        p_ContextMenu.MenuItems.Add(punktLoeschen)
+    End Sub
+
+    ''' <summary>Eintraege zum Abwaehlen und Loeschen der ausgewaehlten Dachobjekte.</summary>
+    Private Sub BuildContextMenuStörobjekt(ByVal p_ContextMenu As ContextMenu)
+        Dim abwaehlen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeselectDisturbObjectItem")
+        Dim loeschen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeleteAllSelectedDisturbObjekts")
+        AddHandler abwaehlen.Click, AddressOf Me.DeselectDisturbObjectItem_Click
+        AddHandler loeschen.Click, AddressOf Me.DeleteAllSelectedDisturbObjekts_Click
+        p_ContextMenu.MenuItems.Add(abwaehlen)
+        p_ContextMenu.MenuItems.Add(loeschen)
+    End Sub
 
 End Class

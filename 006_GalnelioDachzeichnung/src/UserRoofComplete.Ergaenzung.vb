@@ -185,13 +185,9 @@ Partial Public Class UserRoofComplete
 
     Public Property ShowGrid As Boolean
 
-    Public Sub ShowRaster(ByVal p1 As Object)
-    End Sub
 
     Public Property ShowRoofpointInfo As Boolean
 
-    Public Sub ShowZiegelRaster(ByVal p1 As Object)
-    End Sub
 
     Public Property SnaplinesRefreshed As Boolean
 
@@ -216,8 +212,6 @@ Partial Public Class UserRoofComplete
     Public Sub UpdateStatus()
     End Sub
 
-    Public Sub UseRaster(ByVal p1 As Object)
-    End Sub
 
     Public Property Verschattung As Object
 
@@ -436,6 +430,22 @@ Partial Public Class UserRoofComplete
 
     Public Sub zoomen(ByVal p_Faktor As Single)
         Me.RoofElemente1.zoomen(p_Faktor)
+    End Sub
+
+
+    Public Sub ShowRaster(ByVal p_Anzeigen As Boolean)
+        Me.m_WithRaster = p_Anzeigen
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    Public Sub ShowZiegelRaster(ByVal p_Anzeigen As Boolean)
+        Me.m_ZiegelRaster = p_Anzeigen
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    ''' <summary>Schaltet das Ziegelraster ein oder aus.</summary>
+    Public Sub UseRaster(ByVal p_Verwenden As Boolean)
+        Me.ShowZiegelRaster(p_Verwenden)
     End Sub
 
 End Class
