@@ -104,7 +104,7 @@ Partial Public Class RoofElemente
 
         ' Ist ein Gestellsystem hinterlegt, übernimmt es die Platzierung der Module
         gestellsystemPlatziert = False
-        If parentRoof.SelectActualRoofPolygon.getGestellsystemding() IsNot Nothing Then
+        If parentRoof.DatenZeichnung.Gestellsystem IsNot Nothing Then
             x = New Galnelio.[Interface].Gestellsystem.addModuleParameter
             x.AnzModul = p_AnzModul
             x.DachVoll = p_Voll
@@ -113,7 +113,7 @@ Partial Public Class RoofElemente
             x.Bereich = Me.Bereich
             ' True means the mounting system placed the modules and the built-in grid is skipped.
             ' False falls back to the grid below.
-            gestellsystemPlatziert = CType(parentRoof.SelectActualRoofPolygon.getGestellsystemding(), Galnelio.[Interface].Gestellsystem.IGestellsystem).platziereModule(x, Me)
+            gestellsystemPlatziert = CType(parentRoof.DatenZeichnung.Gestellsystem, Galnelio.[Interface].Gestellsystem.IGestellsystem).platziereModule(x, Me)
         End If
 
         ' Offsets für die Verblechung (Dachrand) ermitteln
@@ -391,7 +391,7 @@ Partial Public Class RoofElemente
                                             If p_AnzModul = 0 Then
                                                 ' Gewünschte Anzahl erreicht
                                                 Me.Platzierungsbereich = RectangleF.Empty
-                                                Me.Dachteil.Verschattung.Aktualisieren(parentRoof.Zeichnungsgroesse.Width, parentRoof.Zeichnungsgroesse.Height)
+                                                Me.VerschattungAktualisieren(parentRoof.Zeichnungsgroesse)
                                                 Me.AktualisiereModule()
                                                 Me.AktualisiereAnzeige()
                                                 UpdateProjektMonitor12(False, False, True)
@@ -496,7 +496,7 @@ Partial Public Class RoofElemente
         Me.RandUnten_cm = CSng(Me.RandUnten_cm - offsetUnten / 10)
 
         Me.AktualisiereModule()
-        Me.Dachteil.Verschattung.Aktualisieren(parentRoof.Zeichnungsgroesse.Width, parentRoof.Zeichnungsgroesse.Height)
+        Me.VerschattungAktualisieren(parentRoof.Zeichnungsgroesse)
         UpdateProjektMonitor12(False, False, True)
         Me.Geaendert = True
         Me.AktualisiereAnzeige()

@@ -3,8 +3,6 @@ Imports Galnelio.Dachzeichnung.Data
 
 Partial Public Class RoofElemente
 
-    Public Sub AbschliessenModulplatzierung()
-    End Sub
 
     Public Property ActualModus As Boolean
 
@@ -197,7 +195,6 @@ Partial Public Class RoofElemente
 
     Public Property DachmodulMasstabProzent As Single
 
-    Public Property Dachteil As Object
 
 
 
@@ -240,13 +237,7 @@ Partial Public Class RoofElemente
     Public Sub ErmittleKabel()
     End Sub
 
-    Public Function ErmittlePlatzierungsbereich() As RectangleF
-        Return Nothing
-    End Function
 
-    Public Function ErzeugeModul(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property ExterneBerechnung As Object
 
@@ -405,9 +396,6 @@ Partial Public Class RoofElemente
 
     Public Property IstKontextMenuGeteilt As Boolean
 
-    Public Function IstModulPlatzierbar(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function IstModulPositionGueltig(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
         Return False
@@ -586,13 +574,7 @@ Partial Public Class RoofElemente
     Public Sub PrepareGestellsystem()
     End Sub
 
-    Public Function PruefeModulAuswahl(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function PruefeModulPlatzierung(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
         Return False
@@ -906,14 +888,10 @@ Partial Public Class RoofElemente
     Public Sub VerkabelungsEbeneVorbereiten()
     End Sub
 
-    Public Sub VerschattungAktualisieren(ByVal p1 As Object)
-    End Sub
 
     Public Sub VorVerschieben()
     End Sub
 
-    Public Sub VorbereitenModulplatzierung()
-    End Sub
 
     Public Property ZeichenLayer As Object
 
@@ -2643,6 +2621,63 @@ Partial Public Class RoofElemente
         AddHandler loeschen.Click, AddressOf Me.DeleteAllSelectedDisturbObjekts_Click
         p_ContextMenu.MenuItems.Add(abwaehlen)
         p_ContextMenu.MenuItems.Add(loeschen)
+    End Sub
+
+
+    ''' <summary>True, wenn ein Dach mit mindestens drei Punkten und eine Modulgroesse fuer die Ausrichtung vorliegen.</summary>
+    Public Function PruefeModulPlatzierung(ByVal p_IstHochkant As Boolean, ByVal p_zeigeKeineMeldungenAn As Boolean) As Boolean
+        If m_Points Is Nothing OrElse m_Points.Length < 3 Then Return False
+        Dim groesse As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Return groesse.Width > 0 AndAlso groesse.Height > 0
+    End Function
+
+    ''' <summary>True, wenn fuer die Ausrichtung ein Modul mit Groesse ausgewaehlt ist.</summary>
+    Public Function PruefeModulAuswahl(ByVal p_IstHochkant As Boolean, ByVal p_zeigeKeineMeldungenAn As Boolean) As Boolean
+        Dim groesse As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Return groesse.Width > 0 AndAlso groesse.Height > 0
+    End Function
+
+    ''' <summary>Bereich (Pixel), in dem Module platziert werden: der vorgegebene Bereich oder die gueltige Dachflaeche.</summary>
+    Public Function ErmittlePlatzierungsbereich() As RectangleF
+        If Not Me.Bereich.IsEmpty Then Return Me.Bereich
+        Using grafik As Graphics = Me.CreateGraphics()
+            Return Me.GetRegionValidReal(0, False).GetBounds(grafik)
+        End Using
+    End Function
+
+    ''' <summary>Legt ein Modul der Ausrichtung an der Position (mm auf dem Dach) an, so wie AddModulFeld es tut.</summary>
+    Public Function ErzeugeModul(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_Position_mm As Point, ByVal p_Ansicht As Object) As Controls.PVModul
+        Dim groesse_mm As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Dim groesse_px As New Size(CInt(groesse_mm.Width / 10 * Me.ScaleFactor), CInt(groesse_mm.Height / 10 * Me.ScaleFactor))
+        Dim modul As New Controls.PVModul(Me, groesse_px, New Controls.PVModul.delegateAddModulNachReferenzModul(AddressOf Me.AddModulNachReferenzModul), p_IstHochkant, -1, -1, -1, Nothing, -1, Me.m_ModulHoeheZ_m, 0, 0)
+        modul.Location = New Point(CInt(p_Position_mm.X / 10 * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(p_Position_mm.Y / 10 * Me.ScaleFactor + m_OffsetYTemp_cm))
+        modul.sizeInMM = groesse_mm
+        modul.locationInMM = p_Position_mm
+        modul.PositionInMM = p_Position_mm
+        Return modul
+    End Function
+
+    ''' <summary>
+    ''' True, wenn die Spalte frei ist, das Modul ganz in der gueltigen Flaeche liegt und kein
+    ''' anderes Modul an seiner Stelle liegt.
+    ''' </summary>
+    Public Function IstModulPlatzierbar(ByVal p_BereichInnerhalb As Boolean, ByVal p_SpalteFrei As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_DachRegion As Region, ByVal p_RegionValid As Region) As Boolean
+        If p_Modul Is Nothing OrElse Not p_SpalteFrei Then Return False
+        Dim flaeche As New Region(New Rectangle(p_Modul.Location, New Size(p_Modul.Width, p_Modul.Height)))
+        If p_RegionValid IsNot Nothing AndAlso Not Me.IsRegionInRegion(flaeche, p_RegionValid) Then Return False
+        Return Not Me.HasModulOn(New Rectangle(p_Modul.PositionInMM, Size.Round(p_Modul.sizeInMM)))
+    End Function
+
+    Public Sub VorbereitenModulplatzierung()
+        Me.UpdateRegion()
+    End Sub
+
+    Public Sub AbschliessenModulplatzierung()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub VerschattungAktualisieren(ByVal p_Zeichnungsgroesse As Object)
+        Me.Invalidate()
     End Sub
 
 End Class

@@ -177,7 +177,6 @@ Partial Public Class UserRoofComplete
     Public Sub SeitenansichtEinblenden()
     End Sub
 
-    Public Property SelectActualRoofPolygon As Object
 
     Public Property ShowDachkonstruktion As Boolean
 
