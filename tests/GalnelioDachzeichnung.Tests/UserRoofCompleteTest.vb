@@ -1,0 +1,56 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Xml.Serialization
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports Xunit
+
+Public Class UserRoofCompleteTest
+
+    ' A rectangular roof 10 m x 6 m is drawn through its data model, a module field of 2 rows and
+    ' 3 columns is placed on it, the drawing is written as XML and read back: the read drawing has
+    ' the same 4 corners and the same 2 x 3 = 6 modules.
+    <Fact>
+    Public Sub Dach_Modulfeld_XmlSpeichernUndLesen()
+        Using dach As New UserRoofComplete()
+            Dim daten As New Dachzeichnung()
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)),
+                New RoofPoint(1, "", New PointF(10000, 0)),
+                New RoofPoint(2, "", New PointF(10000, 6000)),
+                New RoofPoint(3, "", New PointF(0, 6000))}
+            dach.DatenZeichnung = daten
+            dach.importDatenAusDatenDachzeichnung(daten)
+
+            ' Modules 1000 x 1700 mm with 20 mm gaps, starting 500 mm from the left and 500 mm
+            ' from the top edge.
+            Dim feld As New Controls.ModulField()
+            feld.Left_mm = 500
+            feld.Top_mm = 500
+            feld.ModulAbmessungen_mm = New Size(1000, 1700)
+            feld.ModulGroesse = New Size(20, 20)
+            feld.IstModulFeld = True
+            feld.Zeilenanzahl = 2
+            feld.Spaltenanzahl = 3
+            dach.RoofElemente1.AddModulFeld(feld)
+            Assert.Equal(6, dach.RoofElemente1.ListePVModule.Count)
+
+            Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+
+            Dim serializer As New XmlSerializer(GetType(Dachzeichnung))
+            Dim text As New StringWriter()
+            serializer.Serialize(text, gespeichert)
+            Dim gelesen As Dachzeichnung = DirectCast(serializer.Deserialize(New StringReader(text.ToString())), Dachzeichnung)
+
+            Assert.Equal(4, gelesen.ListeDachEckpunkte.Count)
+            For i As Integer = 0 To 3
+                Assert.Equal(gespeichert.ListeDachEckpunkte(i).DirektePosition_mm, gelesen.ListeDachEckpunkte(i).DirektePosition_mm)
+            Next
+            Assert.Equal(6, gelesen.ListePVModule.Count)
+            For i As Integer = 0 To 5
+                Assert.Equal(gespeichert.ListePVModule(i).Position_m, gelesen.ListePVModule(i).Position_m)
+            Next
+        End Using
+    End Sub
+
+End Class
