@@ -4,6 +4,11 @@ Namespace Data
 
 Partial Class Rail
 
+    ''' <summary>The data of a drawn Rail, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
+    Public Sub New(ByVal p_Control As Controls.Rail, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
+        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+    End Sub
+
     Public Sub New()
         MyBase.New()
     End Sub
