@@ -16,7 +16,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
         Dim positionOnRoofXY As PointF
 
         ' A locked drawing ignores the move request completely.
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
 
@@ -259,7 +259,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 Me.CopyDachobjekt(obj)
                 Me.removeDisturbObjekt(obj.Ki)
                 'Hinzugefügte Module aus dem Dach entfernen
-                Me.removeModul(obj.ID)
+                Me.DeleteModul(obj.ID)
 
                 ' Clearing the module list marks the roof object as the clipboard content.
                 m_listSelektiertePVModuleDieKopiertWerdenSollen = Nothing

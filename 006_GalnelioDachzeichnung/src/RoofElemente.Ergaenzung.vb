@@ -15,14 +15,8 @@ Partial Public Class RoofElemente
     Public Sub AddToSelection()
     End Sub
 
-    Public Sub AktualisiereAnzeige()
-    End Sub
 
-    Public Sub AktualisiereModule()
-    End Sub
 
-    Public Sub AktualisiereRegionen()
-    End Sub
 
     Public Sub AktualisiereStatus()
     End Sub
@@ -31,11 +25,7 @@ Partial Public Class RoofElemente
 
     Public Property AktuellesKabel As Object
 
-    Public Sub AnfangsverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p1 As Object)
-    End Sub
 
     Public Property AnschlussDoseGroesse As Single
 
@@ -108,9 +98,6 @@ Partial Public Class RoofElemente
 
     Public Property Bereich As RectangleF
 
-    Public Function BereinigeRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Sub BereiteStrangverschaltungVor()
     End Sub
@@ -163,17 +150,8 @@ Partial Public Class RoofElemente
 
     Public Property CheckForVerschattung As Boolean
 
-    Public Function CheckRoofPoints(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function CheckRoofSurface(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function ChkDachobjektAusserhalbRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Sub CleanupRoofModuleAfterStatikBerechnung()
     End Sub
@@ -181,8 +159,6 @@ Partial Public Class RoofElemente
     Public Sub ClearModulSelection()
     End Sub
 
-    Public Sub ClearRoofShape()
-    End Sub
 
     Public Sub ClearRoof()
     End Sub
@@ -191,8 +167,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub CreateKabelverbindung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
-    End Sub
 
     Public Function CutMakierterModulToClipBoard() As Object
         Return Nothing
@@ -220,14 +194,11 @@ Partial Public Class RoofElemente
 
     Public Property DachRechteck As RectangleF
 
-    Public Property DachRegion As Region
 
     Public Property Dach_Modus As Boolean
 
     Public Property Dachflaeche As Object
 
-    Public Sub DachkonstruktionUnselectAll()
-    End Sub
 
     Public Sub DachkonstruktionenAktualisieren(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -238,11 +209,7 @@ Partial Public Class RoofElemente
 
     Public Property Dachteil As Object
 
-    Public Sub DeleteAllModules()
-    End Sub
 
-    Public Sub DeleteSelectedModule()
-    End Sub
 
     Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
         Return Nothing
@@ -251,8 +218,6 @@ Partial Public Class RoofElemente
     Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub DeselektiereAlleStoerobjekte()
-    End Sub
 
     Public Sub DrawSelectedRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -273,16 +238,12 @@ Partial Public Class RoofElemente
 
     Public Property EbenenGroesse As PictureBox
 
-    Public Sub ElementeAktualisieren()
-    End Sub
 
     Public Property EmpiricalWidth As Single
 
     Public Sub EndUpdate()
     End Sub
 
-    Public Sub EndverbindungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
 
@@ -311,11 +272,7 @@ Partial Public Class RoofElemente
 
     Public Property FrameAbstandUnten_cm As Single
 
-    Public Property FreieDachRegion As Region
 
-    Public Function FromDisplayToPhysical(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property GapSize As Single
 
@@ -327,9 +284,6 @@ Partial Public Class RoofElemente
 
     Public Property GestellObjekt As Object
 
-    Public Function GetAbstand_mm(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function GetArrayDachPositionInPixelLeftBottomIsZeroOnModulfield() As Object
@@ -340,13 +294,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetDachPfad() As Drawing2D.GraphicsPath
-        Return Nothing
-    End Function
 
-    Public Function GetDachRegion() As Region
-        Return Nothing
-    End Function
 
     Public Function GetDachausschnitte(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
         Return Nothing
@@ -362,9 +310,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetInvertRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
 
     Public Function GetKabel(ByVal p1 As Object) As Object
         Return Nothing
@@ -374,13 +319,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetMarkRectangle() As RectangleF
-        Return Nothing
-    End Function
 
-    Public Function GetModus() As Object
-        Return Nothing
-    End Function
 
     Public Function GetNachbarAnschlussDose(ByVal p1 As Object) As Object
         Return Nothing
@@ -391,21 +330,12 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As RectangleF
+    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Rectangle
         Return Nothing
     End Function
 
-    Public Function GetRealRegion() As Region
-        Return Nothing
-    End Function
 
-    Public Function GetRectangleFSichtbarerBereich() As RectangleF
-        Return Nothing
-    End Function
 
-    Public Function GetRegionDachReal() As Object
-        Return Nothing
-    End Function
 
     Public Function GetRegionFromModulBody(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
         Return Nothing
@@ -415,27 +345,14 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property GetRegion As Region
 
-    Public Function GetSchattenFarbe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetSelectedRoofpoint() As Object
-        Return Nothing
-    End Function
 
     Public Function GetSperrRegion() As Region
         Return Nothing
     End Function
 
-    Public Function GetStrangKey(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetTransformationsMatrix() As Object
-        Return Nothing
-    End Function
 
     Public Property GetUnvalidRegionReal As Object
 
@@ -443,9 +360,6 @@ Partial Public Class RoofElemente
 
     Public Property GrundMoniereung As Object
 
-    Public Function HasModulOn(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Sub HidePVModulForm()
     End Sub
@@ -461,44 +375,21 @@ Partial Public Class RoofElemente
     Public Sub HorizontAktualisieren(ByVal p1 As Object)
     End Sub
 
-    Public Sub InvalidateRectangle(ByVal p1 As Object)
-    End Sub
 
-    Public Function IsClosedContourValid(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property IsLoaded As Boolean
 
-    Public Function IsLocked() As Boolean
-        Return False
-    End Function
 
     Public Property IsLoeschModus As Boolean
 
     Public Property IsNewRoof As Boolean
 
-    Public Function IsPathIntersectingObjects(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsRegionInsideRoof(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsRegionIntersectingRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property IsReplacingPVModulEinheitenInStrangverschaltung As Boolean
 
-    Public Function IsRoofPointShiftPossible(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IsSelectionLocked() As Boolean
-        Return False
-    End Function
 
     Public Property IsTauschModus As Boolean
 
@@ -508,21 +399,12 @@ Partial Public Class RoofElemente
 
     Public Property IstAbgeleitet As Boolean
 
-    Public Function IstBereichFrei(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
-        Return False
-    End Function
 
-    Public Function IstBereichInnerhalb(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function IstBlechdach(ByVal p1 As Object) As Boolean
         Return False
     End Function
 
-    Public Function IstDieseCoordinateInPolygon(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function IstDirekteVerbindungMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         Return False
@@ -530,7 +412,6 @@ Partial Public Class RoofElemente
 
     Public Property IstFesteFarbskala As Boolean
 
-    Public Property IstGesperrt As Boolean
 
     Public Property IstKontextMenuGeteilt As Boolean
 
@@ -544,8 +425,6 @@ Partial Public Class RoofElemente
 
     Public Property KabelBreite As Single
 
-    Public Sub KabelDarstellungAktualisieren()
-    End Sub
 
     Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -555,22 +434,10 @@ Partial Public Class RoofElemente
     Public Sub KabelSpeichern()
     End Sub
 
-    Public Sub KabelStrangAnfangAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub KabelStrangEndeAnlegen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub KableAnlegenUndVerbinden(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
-    End Sub
 
-    Public Function Kanten_Punkte_nach_Ausrichtung_um_Offset_korrigiert(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function KeineModuleVorhanden() As Boolean
-        Return False
-    End Function
 
     Public Property KontaktverbindungRect As RectangleF
 
@@ -588,8 +455,6 @@ Partial Public Class RoofElemente
     Public Sub LoescheDachnachberechung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub LoescheModule()
-    End Sub
 
     Public Sub LoescheSelektierteStoerobjekte()
     End Sub
@@ -663,17 +528,8 @@ Partial Public Class RoofElemente
     Public Sub ModuleLaden()
     End Sub
 
-    Public Function ModulfeldBreite(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function ModulfeldDistanz(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function ModulfeldGleichModulgroesse(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
     ''' <summary>Anzahl der anderen Modulfelder, deren Flaeche das Modulfeld mit der ID schneidet.</summary>
     Public Function ModulfeldSchnittpunkte(ByVal p_ModulfeldID As Integer) As Integer
@@ -698,9 +554,6 @@ Partial Public Class RoofElemente
 
     Public Property MouseDownLocation As PointF
 
-    Public Function MoveCoordinatesystemTo(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub MoveSelectedPVDisturbObjects(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -710,15 +563,10 @@ Partial Public Class RoofElemente
     Public Sub NachVerschieben()
     End Sub
 
-    Public Function Naechster_NeueDatenErstellen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub NeuNummerierenModule()
     End Sub
 
-    Public Sub Neuzeichnen()
-    End Sub
 
     Public Sub NotifyLanguageChanged()
     End Sub
@@ -737,15 +585,8 @@ Partial Public Class RoofElemente
 
     Public Property Origin_Y As Object
 
-    Public Sub PVmodulUnselectAll()
-    End Sub
 
-    Public Sub PasstAufsDach(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
-    Public Function PfadUeberschneidetSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property PictureBoxDach As PictureBox
 
@@ -753,9 +594,6 @@ Partial Public Class RoofElemente
 
     Public Property PictureBoxSchatten As PictureBox
 
-    Public Function PixelToMM(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property PlacementNeighbourMeasure As Object
 
@@ -785,7 +623,6 @@ Partial Public Class RoofElemente
     Public Sub RaiseDachelementChangedEvent(ByVal p1 As Object)
     End Sub
 
-    Public Property RandRegion As Region
 
     Public Property Randabstand As Single
 
@@ -800,12 +637,7 @@ Partial Public Class RoofElemente
     Public Sub RecalcRoofEinheit()
     End Sub
 
-    Public Function RedoMe(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Sub RedrawAll()
-    End Sub
 
     Public Property ReferenzModul As Object
 
@@ -815,11 +647,7 @@ Partial Public Class RoofElemente
     Public Sub RefreshTableLayout()
     End Sub
 
-    Public Property RegionFreeUnselect As Region
 
-    Public Function RegionIsInRegion(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
-    End Function
 
     Public Sub RemovePVModulsWithWert1(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -828,17 +656,11 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub RemoveRoofPoint(ByVal p1 As Object)
-    End Sub
 
     Public Sub Removeconnection(ByVal p1 As Object)
     End Sub
 
-    Public Sub ResetMarkRectangle()
-    End Sub
 
-    Public Sub ResetObjekteUnterMaus()
-    End Sub
 
     Public Sub ResetSelection(Optional ByVal p1 As Object = Nothing)
     End Sub
@@ -851,16 +673,10 @@ Partial Public Class RoofElemente
 
     Public Property ResizingFactor As Single
 
-    Public Function RoofAufgewaehlt() As Boolean
-        Return False
-    End Function
 
     Public Sub RoofAusblendungLoeschen()
     End Sub
 
-    Public Function RoofControlToPVModulToAnschlussDose(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
@@ -877,8 +693,6 @@ Partial Public Class RoofElemente
 
     Public Property RoofPointPositionRel As Object
 
-    Public Sub RoofPointUnselectAll()
-    End Sub
 
 
     Public Property RoofShape As Control
@@ -888,8 +702,6 @@ Partial Public Class RoofElemente
     Public Sub RoofpointInfoAktualisieren(ByVal p1 As Object)
     End Sub
 
-    Public Sub RoofpointsAktualisieren()
-    End Sub
 
     Public Property RoofpointsSet As Boolean
 
@@ -921,15 +733,10 @@ Partial Public Class RoofElemente
     Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
 
-    Public Function SeitenansichtMoeglich() As Boolean
-        Return False
-    End Function
 
     Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub SelectElementsInMarkRectangle()
-    End Sub
 
     Public Property SelectedDachobjektIndex As Integer
 
@@ -951,8 +758,6 @@ Partial Public Class RoofElemente
     Public Sub SetCenteredModules()
     End Sub
 
-    Public Sub SetDisturbObjectSelected(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Function SetKontactverbindingendpunkt(ByVal p1 As Object) As Object
         Return Nothing
@@ -961,11 +766,7 @@ Partial Public Class RoofElemente
     Public Sub SetRoofValid(ByVal p1 As Object)
     End Sub
 
-    Public Sub SetRoofpointLocation(ByVal p1 As Object)
-    End Sub
 
-    Public Sub SetRoofpoints(ByVal p1 As Object)
-    End Sub
 
 
     Public Sub SetSchienen(ByVal p1 As Object)
@@ -990,14 +791,9 @@ Partial Public Class RoofElemente
     Public Sub ShowRoofpointShift(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub ShowUnselectedDisturbObject(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Property ShowVerschiebungsInfo As Boolean
 
-    Public Function SichererAbruf(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property SichtbareModuleAnzahl As Integer
 
@@ -1054,15 +850,10 @@ Partial Public Class RoofElemente
     Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub UPDATEAnzahlKonstruktion()
-    End Sub
 
     Public Property Ueberstand_mm As Single
 
-    Public Property UnvalidRegion As Region
 
-    Public Sub UpdateDachRegion()
-    End Sub
 
     Public Sub UpdateDachobjektAuswahlControl()
     End Sub
@@ -1070,8 +861,6 @@ Partial Public Class RoofElemente
     Public Sub UpdateModulAnzahl()
     End Sub
 
-    Public Sub UpdateModulAuswahl()
-    End Sub
 
     Public Sub UpdateModulListe()
     End Sub
@@ -1082,11 +871,7 @@ Partial Public Class RoofElemente
     Public Sub UpdatePunkt2Punkt()
     End Sub
 
-    Public Sub UpdateScreen(ByVal p1 As Object)
-    End Sub
 
-    Public Sub UpdateSelectionStatus()
-    End Sub
 
     Public Sub UpdateStatikEingaben()
     End Sub
@@ -1100,11 +885,7 @@ Partial Public Class RoofElemente
     Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
     End Sub
 
-    Public Sub UpdateZeichnung()
-    End Sub
 
-    Public Sub VerbindungDirektErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -1121,8 +902,6 @@ Partial Public Class RoofElemente
     Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
     End Sub
 
-    Public Sub VerbindungNachObenErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -1130,8 +909,6 @@ Partial Public Class RoofElemente
     Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
     End Sub
 
-    Public Sub VerbindungWaagerechtErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
@@ -1177,8 +954,6 @@ Partial Public Class RoofElemente
     Public Sub ZeichneModulansicht()
     End Sub
 
-    Public Sub ZeichneModuleUndKabelNeu()
-    End Sub
 
     Public Sub ZeichneStraenge()
     End Sub
@@ -1189,12 +964,7 @@ Partial Public Class RoofElemente
     Public Sub ZeichneWechselrichter()
     End Sub
 
-    Public Sub ZeichnungAktualisieren()
-    End Sub
 
-    Public Function Zeichnung_XML_updateTabelleVonZFADateiMitFaktuellemCode(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property Zeichung2D_Size_px As Single
 
@@ -1223,11 +993,7 @@ Partial Public Class RoofElemente
     Public Sub aktualisiereDachModus(ByVal p1 As Object)
     End Sub
 
-    Public Sub aktualisiereKabelAnzeige()
-    End Sub
 
-    Public Sub aktualisiereModulAnzeige()
-    End Sub
 
     Public Sub aktualisierePowerFormular()
     End Sub
@@ -1247,8 +1013,6 @@ Partial Public Class RoofElemente
 
     Public Property anzahlSelektierteModule As Integer
 
-    Public Sub auswahlAufheben()
-    End Sub
 
     Public Sub berechneZusammengefassteModulfelder()
     End Sub
@@ -1271,17 +1035,11 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Sub clearDachobject()
-    End Sub
 
-    Public Sub clearLists()
-    End Sub
 
     Public Sub clearMarkingRect(ByVal p1 As Object)
     End Sub
 
-    Public Sub clearVerschattung()
-    End Sub
 
     Public Property cmTOpx As Object
 
@@ -1289,9 +1047,6 @@ Partial Public Class RoofElemente
 
     Public Property cm_hoehe_wiederholung As Single
 
-    Public Function cm_pro_Pixel(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function copyAndPasteObjekt(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
@@ -1310,28 +1065,18 @@ Partial Public Class RoofElemente
 
     Public Property dachZeichnung As Object
 
-    Public Sub deSelectAnschlussDosenUndKabel()
-    End Sub
 
     Public Property decAnschlussDoseAbstandDurchmesser As Single
 
     Public Sub deleteAllModulFields()
     End Sub
 
-    Public Sub deleteKabel(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
-    Public Sub deleteSelectedKabel(ByVal p1 As Object)
-    End Sub
 
-    Public Sub deleteSelectedRoofElement()
-    End Sub
 
     Public Sub deleteSelectetModulField()
     End Sub
 
-    Public Sub deselectAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Property dickePVModulmitZoom As Single
 
@@ -1339,43 +1084,21 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub entferneAnschlussDoseAusSelektion(ByVal p1 As Object)
-    End Sub
 
     Public Function entferneModulAusErstemStrang(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
     End Function
 
-    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p1 As Object)
-    End Sub
 
-    Public Function generateDachzeichnungPositions(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property gesamtBreite As Single
 
-    Public Function getAnschlussDoseFuerModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
-    Public Function getAnschlussDosePVModulVonModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
-
-    Public Function getAnschlussDosePVModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
-    Public Function getAnzahlKabel() As Integer
-        Return 0
-    End Function
 
-    Public Function getAnzahlSelectedModule() As Integer
-        Return 0
-    End Function
+
 
     Public Function getAufstaenderung(ByVal p1 As Object) As Object
         Return Nothing
@@ -1402,20 +1125,10 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getDachmodulIstHochkant(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
-
-    Public Property getDachmodus As Boolean
 
 
-    Public Function getElementUeberID(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function getFreieRegion(ByVal p1 As Object) As Region
-        Return Nothing
-    End Function
+
 
     Public Property getGapBottom As Object
 
@@ -1465,22 +1178,13 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getPVModulByName(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
     Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
         Return Nothing
     End Function
 
-    Public Function getPVModuleMitAnschlussDoseId(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function getPixelProsm_x() As Object
-        Return Nothing
-    End Function
 
     Public Function getQuerlatteArt(ByVal p1 As Object) As Object
         Return Nothing
@@ -1494,9 +1198,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getSelectedModulCount() As Integer
-        Return 0
-    End Function
 
     Public Function getSelectedModuleValidRegion() As Region
         Return Nothing
@@ -1527,9 +1228,6 @@ Partial Public Class RoofElemente
 
     Public Property getYMin As Object
 
-    Public Function gibModus() As Object
-        Return Nothing
-    End Function
 
     Public Function gibScrollContainer() As Object
         Return Nothing
@@ -1541,11 +1239,7 @@ Partial Public Class RoofElemente
 
     Public Property i_Ruhepunkt As Object
 
-    Public Sub initialisiereAnschlussDoseAlsAnfangsPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub initialisiereAnschlussDoseAlsEndPunktEinesStranges(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Function isAnschlussdosenClockwise(ByVal p1 As Object) As Boolean
         Return False
@@ -1582,15 +1276,9 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function istAusserhalbDach(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Property istHintergrundbildGeladen As Boolean
 
-    Public Function istHochformat(ByVal p1 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function istModulAnschlussGleicheSeite(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         Return False
@@ -1671,9 +1359,6 @@ Partial Public Class RoofElemente
 
     Public Property m_moduleAbstand As Single
 
-    Public Function manageLastDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property markierterBereich As RectangleF
 
@@ -1705,9 +1390,6 @@ Partial Public Class RoofElemente
 
     Public Property panelOffset As Single
 
-    Public Function pfadeUeberschneidenSich(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Boolean
-        Return False
-    End Function
 
     Public Function pictureBoxRoof_MouseDown(ByVal p1 As Object, ByVal p2 As Object) As Object
         Return Nothing
@@ -1729,17 +1411,11 @@ Partial Public Class RoofElemente
 
     Public Property raster As Object
 
-    Public Sub redrawSelection()
-    End Sub
 
-    Public Sub refreshModule()
-    End Sub
 
     Public Sub removeDisturbObjekt(ByVal p1 As Object)
     End Sub
 
-    Public Sub removeModul(ByVal p1 As Object)
-    End Sub
 
     Public Sub reorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1751,8 +1427,6 @@ Partial Public Class RoofElemente
     Public Sub res_InstanceCreateModulliste(ByVal p1 As Object)
     End Sub
 
-    Public Sub resetAllSelectedModules()
-    End Sub
 
     Public Sub resetAuswahl()
     End Sub
@@ -1764,9 +1438,6 @@ Partial Public Class RoofElemente
 
     Public Property roof_width_cm As Single
 
-    Public Function saveDachzeichnung(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Sub saveRoofBuffer()
     End Sub
@@ -1780,8 +1451,6 @@ Partial Public Class RoofElemente
     Public Sub selectedRoofIndexshiftStart(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub selectiereAllePVModules()
-    End Sub
 
     Public Sub selectionModuleAborted()
     End Sub
@@ -1793,8 +1462,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub setModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub setPVModulActive(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1802,32 +1469,20 @@ Partial Public Class RoofElemente
     Public Sub setVertikalOderHorizontalGridOnSelectedDachkonstruktion()
     End Sub
 
-    Public Sub setZoom(ByVal p1 As Object)
-    End Sub
 
     Public Sub setzeAufstaenderung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub setzeKabelAnfang(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub setzeKabelEnde(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub setzeKabel(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Sub setzeMarkierung(ByVal p1 As Object)
     End Sub
 
-    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub setzeZoom(ByVal p1 As Object)
-    End Sub
 
     Public Sub sortiereHorVertKabel(ByVal p1 As Object)
     End Sub
@@ -1850,18 +1505,11 @@ Partial Public Class RoofElemente
     Public Sub updateDatagrid()
     End Sub
 
-    Public Function warnungWennGestellsystem(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Sub zeichneModulSelektiert(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Sub zeichneStrangverschaltungNeu(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub zoomen(ByVal p1 As Object)
-    End Sub
 
 
     ''' <summary>Abstand der Kabel zueinander und zur Anschlussdose.</summary>
@@ -1971,45 +1619,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetAnschlussDoseAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetAnzahlSelektierterAnschlussDosen() As Integer
-        Return 0
-    End Function
 
-    Public Function GetDachhakenAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachkonstruktionAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachobjektAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetDachpunktAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Function GetKabelOffsetPixel() As Object
         Return Nothing
     End Function
 
-    Public Function GetKabelPointAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetModulAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function GetSchieneAtPosition(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
     Public Property HasFirst As Boolean
 
@@ -2057,8 +1678,6 @@ Partial Public Class RoofElemente
     Public Sub SelectStrangElements()
     End Sub
 
-    Public Sub SetElementUnterMaus(ByVal p1 As Object)
-    End Sub
 
     Public Property ShowModulRaster As Boolean
 
@@ -2088,13 +1707,7 @@ Partial Public Class RoofElemente
 
     Public Property gesperrt As Boolean
 
-    Public Function getDacheckPunkteCM() As Object
-        Return Nothing
-    End Function
 
-    Public Function getModulHoehe() As Object
-        Return Nothing
-    End Function
 
     Public Property hatElemente As Boolean
 
@@ -2116,17 +1729,8 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function selectiereAllePVModule() As Object
-        Return Nothing
-    End Function
 
-    Public Function setDacheckPunkteCM(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
-    Public Function setModulHoehe(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
 
 
 
@@ -2296,5 +1900,625 @@ Partial Public Class RoofElemente
             Return s_SprachTexte
         End Get
     End Property
+
+
+    ''' <summary>Flaeche des Daches (Umriss der Dachpunkte).</summary>
+    Public ReadOnly Property DachRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    Public Function GetDachRegion() As Region
+        Return m_RoofRegion
+    End Function
+
+    Public ReadOnly Property GetRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    ''' <summary>Gueltige Dachflaeche: Dach ohne Ueberstaende.</summary>
+    Public Function GetRealRegion() As Region
+        Return m_RoofRegionValid
+    End Function
+
+    ''' <summary>Freie Dachflaeche: gueltige Flaeche ohne Dachobjekte.</summary>
+    Public ReadOnly Property FreieDachRegion As Region
+        Get
+            Return m_RoofRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Der Teil der Region, der auf der freien Dachflaeche liegt.</summary>
+    Public Function getFreieRegion(ByVal p_Region As Region) As Region
+        Dim frei As Region = p_Region.Clone()
+        If m_RoofRegionFree IsNot Nothing Then frei.Intersect(m_RoofRegionFree)
+        Return frei
+    End Function
+
+    Public ReadOnly Property RandRegion As Region
+        Get
+            Return m_RandRegion
+        End Get
+    End Property
+
+    Public ReadOnly Property RegionFreeUnselect As Region
+        Get
+            Return m_RoofUnselectedRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Ungueltige Bereiche (Raender), beim Aktualisieren der Regionen gesammelt.</summary>
+    Public Property UnvalidRegion As New Region(Rectangle.Empty)
+
+    ''' <summary>Die Region beschraenkt auf die Dachflaeche.</summary>
+    Public Function BereinigeRegion(ByVal p_Region As Region) As Region
+        Dim bereinigt As Region = p_Region.Clone()
+        If m_RoofRegion IsNot Nothing Then bereinigt.Intersect(m_RoofRegion)
+        Return bereinigt
+    End Function
+
+    ''' <summary>True, wenn die Region ganz auf dem Dach liegt.</summary>
+    Public Function PasstAufsDach(ByVal p_Region As Region, ByVal p_DachRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_DachRegion)
+    End Function
+
+    Public Function RegionIsInRegion(ByVal p_Region As Region, ByVal p_Umgebung As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_Umgebung)
+    End Function
+
+    Public Function IsRegionInsideRoof(ByVal p_Region As Region, ByVal p_RoofRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_RoofRegion)
+    End Function
+
+    ''' <summary>True, wenn sich die beiden Regionen ueberdecken.</summary>
+    Public Function IsRegionIntersectingRegion(ByVal p_Region1 As Region, ByVal p_Region2 As Region) As Boolean
+        If p_Region1 Is Nothing OrElse p_Region2 Is Nothing Then Return False
+        Dim schnitt As Region = p_Region1.Clone()
+        schnitt.Intersect(p_Region2)
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad ein Objekt aus dem Pfad der vorhandenen Objekte beruehrt.</summary>
+    Public Function IsPathIntersectingObjects(ByVal p_Graphics As Graphics, ByVal p_Objekte As Drawing2D.GraphicsPath, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Objekte Is Nothing OrElse p_Pfad Is Nothing Then Return False
+        Dim schnitt As New Region(p_Objekte)
+        schnitt.Intersect(New Region(p_Pfad))
+        Return Not schnitt.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz in der gueltigen Region liegt.</summary>
+    Public Function IstBereichFrei(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), p_GueltigeRegion)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz im Dachumriss liegt.</summary>
+    Public Function IstBereichInnerhalb(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), New Region(p_DachPfad))
+    End Function
+
+    ''' <summary>True, wenn ein Teil des Pfades ausserhalb der gueltigen Dachflaeche liegt.</summary>
+    Public Function istAusserhalbDach(ByVal p_Graphics As Graphics, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_PfadVerschoben As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        Dim ausserhalb As New Region(p_PfadVerschoben)
+        If m_RoofRegionValid IsNot Nothing Then ausserhalb.Exclude(m_RoofRegionValid)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad eines Dachobjekts aus der Region hinausragt.</summary>
+    Public Function ChkDachobjektAusserhalbRegion(ByVal p_Dach As RoofElemente, ByVal p_Graphics As Graphics, ByVal p_Region As Region, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        If p_Region Is Nothing Then Return True
+        Dim ausserhalb As New Region(p_Pfad)
+        ausserhalb.Exclude(p_Region)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn sich die Flaechen der beiden Pfade schneiden.</summary>
+    Public Function pfadeUeberschneidenSich(ByVal p_Flaeche As Object, ByVal p_Pfad1 As Drawing2D.GraphicsPath, ByVal p_Pfad2 As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Pfad1 Is Nothing OrElse p_Pfad2 Is Nothing Then Return False
+        Dim schnitt As New Region(p_Pfad1)
+        schnitt.Intersect(New Region(p_Pfad2))
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+
+    ''' <summary>Anschlussdose des Moduls mit dem Namen.</summary>
+    Public Function getAnschlussDoseFuerModul(ByVal p_ModulName As String) As Controls.AnschlussDosePVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_ModulName Then Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Anschlussdose des Moduls mit der ID.</summary>
+    Public Function RoofControlToPVModulToAnschlussDose(ByVal p_ModulID As Integer) As Controls.AnschlussDosePVModul
+        Dim modul As Controls.PVModul = Me.getPVModulAusListe(p_ModulID)
+        If modul Is Nothing Then Return Nothing
+        Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+    End Function
+
+
+    ''' <summary>
+    ''' Prueft nach dem Einlesen jedes Modul: ein Modul, das ganz auf der freien Dachflaeche liegt,
+    ''' wird wieder bedienbar; ein fehlerhaft liegendes Modul bleibt gesperrt.
+    ''' </summary>
+    Public Sub FehlerhafteModuleEinlesen(ByVal p_KragArm_mm As Decimal, ByVal p_endKlemmenAbstand_mm As Decimal, ByVal p_relevanteDkAusrichtungVertikal As Boolean)
+        Dim freierBereich As Region = Me.GetRegionValid()
+        Dim dachBereich As Region = Me.GetRegionValidReal(0, False)
+        Dim grafik As Graphics = Me.Graphics
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If Me.IsModulOnRoofFreeReal(modul, freierBereich, dachBereich, grafik, False, False) Then
+                modul.ChangeControllable(True)
+            End If
+        Next
+    End Sub
+
+
+    ''' <summary>Sichtbarer Teil der Zeichenflaeche in Pixel, in Koordinaten dieser Flaeche.</summary>
+    Public Function GetRectangleFSichtbarerBereich() As RectangleF
+        Dim sichtbar As New RectangleF(0, 0, Me.Width, Me.Height)
+        If Me.Parent IsNot Nothing Then
+            sichtbar.Intersect(New RectangleF(-Me.Left, -Me.Top, Me.Parent.ClientSize.Width, Me.Parent.ClientSize.Height))
+        End If
+        Return sichtbar
+    End Function
+
+    Public Function GetMarkRectangle() As RectangleF
+        Return m_MarkRectAngleF
+    End Function
+
+    Public Sub ResetMarkRectangle()
+        m_MarkRectAngleF = RectangleF.Empty
+    End Sub
+
+    Public Function GetSelectedRoofpoint() As Integer
+        Return m_SelectedRoofpointID
+    End Function
+
+    Public Sub deSelectAnschlussDosenUndKabel()
+        Me.deselectAnschlussdosen()
+        Me.deselectKabel()
+    End Sub
+
+    ''' <summary>Hebt die Auswahl von Modulen, Anschlussdosen und Kabeln auf.</summary>
+    Public Sub auswahlAufheben()
+        Me.DeselectAllSelectedModule()
+        Me.deSelectAnschlussDosenUndKabel()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel der Zeichnung in mm: 150 px bei Versatz 50 und Massstab 2 px/cm sind 500 mm.</summary>
+    Public Function PixelToMM(ByVal p_Pixel As Single, ByVal p_Versatz As Single) As Single
+        Return (p_Pixel - p_Versatz) / Me.ScaleFactor * 10
+    End Function
+
+    ''' <summary>Bildschirmpunkt der Zeichnung in mm auf dem Dach.</summary>
+    Public Function FromDisplayToPhysical(ByVal p_Punkt As PointF) As PointF
+        Return New PointF(Me.PixelToMM(p_Punkt.X, m_OffsetXTemp_cm), Me.PixelToMM(p_Punkt.Y, m_OffsetYTemp_cm))
+    End Function
+
+    ''' <summary>True, wenn ein Modul die Flaeche (in mm) ueberdeckt.</summary>
+    Public Function HasModulOn(ByVal p_Rechteck_mm As Rectangle) As Boolean
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If New Rectangle(modul.PositionInMM, Size.Round(modul.sizeInMM)).IntersectsWith(p_Rechteck_mm) Then Return True
+        Next
+        Return False
+    End Function
+
+    Public Sub setModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+    End Sub
+
+    ''' <summary>Setzt die Auswahl des Moduls und zeichnet sein Bild neu.</summary>
+    Public Sub zeichneModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+        p_Modul.updateImage()
+    End Sub
+
+    Public Function getDachmodulIstHochkant(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Function istHochformat(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p_Eintrag As MenuItem, ByVal p_Sichtbar As Boolean)
+        p_Eintrag.Visible = p_Sichtbar
+    End Sub
+
+    ''' <summary>Zeichnet den Bereich neu; ein leerer Bereich zeichnet die ganze Flaeche neu.</summary>
+    Public Sub InvalidateRectangle(ByVal p_Bereich As RectangleF)
+        If p_Bereich.IsEmpty Then
+            Me.Invalidate()
+        Else
+            Me.Invalidate(Rectangle.Round(p_Bereich))
+        End If
+    End Sub
+
+    ''' <summary>Aendert den Massstab um den Faktor: 1 / ScaleFactor stellt 1:1 her.</summary>
+    Public Sub zoomen(ByVal p_Faktor As Single)
+        Me.SetScale(Me.ScaleFactor * p_Faktor)
+    End Sub
+
+    ''' <summary>Das oberste sichtbare Element der Liste, dessen Flaeche den Punkt (Pixel) enthaelt.</summary>
+    Private Shared Function ElementAnPosition(Of T As Controls.Item)(ByVal p_Liste As IEnumerable(Of T), ByVal p_Position As Point) As T
+        If p_Liste Is Nothing Then Return Nothing
+        For Each element As T In p_Liste.Reverse()
+            If element.Visible AndAlso New Rectangle(element.Left, element.Top, element.Width, element.Height).Contains(p_Position) Then Return element
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetModulAtPosition(ByVal p_Position As Point) As Controls.PVModul
+        Return ElementAnPosition(Me.ListePVModule, p_Position)
+    End Function
+
+    Public Function GetDachobjektAtPosition(ByVal p_Position As Point) As Controls.Dachobjekt
+        Return ElementAnPosition(Me.ListeStoerObjekte, p_Position)
+    End Function
+
+    Public Function GetDachkonstruktionAtPosition(ByVal p_Position As Point) As Controls.Dachkonstruktion
+        Return ElementAnPosition(Me.ListeDachkonstruktion, p_Position)
+    End Function
+
+    Public Function GetDachhakenAtPosition(ByVal p_Position As Point) As Controls.RafterPoint
+        Return ElementAnPosition(Me.RafterPoints, p_Position)
+    End Function
+
+    Public Function GetDachpunktAtPosition(ByVal p_Position As Point) As Controls.Roofpoint
+        Return ElementAnPosition(Me.RoofpointsControls, p_Position)
+    End Function
+
+    Public Function GetSchieneAtPosition(ByVal p_Position As Point) As Controls.Rail
+        Return ElementAnPosition(Me.ListeSchienen, p_Position)
+    End Function
+
+    Public Function GetAnschlussDoseAtPosition(ByVal p_Position As Point) As Controls.AnschlussDosePVModul
+        Return ElementAnPosition(Me.listeAnschlussDosenPVModul, p_Position)
+    End Function
+
+    Public Function GetKabelPointAtPosition(ByVal p_Position As Point) As Controls.Kabel
+        Return ElementAnPosition(Me.listeKabel, p_Position)
+    End Function
+
+    Private m_ElementUnterMaus As Controls.Item
+
+    ''' <summary>Merkt sich das Element unter der Maus und zeigt mit dem Mauszeiger, ob eines darunter liegt.</summary>
+    Public Sub SetElementUnterMaus(ByVal p_Element As Controls.Item)
+        m_ElementUnterMaus = p_Element
+        Me.Cursor = If(p_Element Is Nothing, Cursors.Default, Cursors.Hand)
+    End Sub
+
+    Public Sub UpdateScreen(ByVal p_Dach As UserRoofComplete)
+        Me.Refresh()
+    End Sub
+
+    Public Sub AktualisiereRegionen()
+        Me.UpdateRegion()
+    End Sub
+
+    Public Sub AktualisiereAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub AktualisiereModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub KabelDarstellungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub Neuzeichnen()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub RedrawAll()
+        Me.Refresh()
+    End Sub
+
+    Public Sub RoofpointsAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateZeichnung()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichnungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichneModuleUndKabelNeu()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereKabelAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereModulAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub refreshModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub redrawSelection()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ElementeAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+
+    ''' <summary>Zeigt oder verbirgt die Dachpunkte.</summary>
+    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Visible = p_Sichtbar
+        Next
+        Me.RoofpointsSet = p_Sichtbar
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ClearRoofShape()
+        If Me.RoofShape IsNot Nothing Then Me.RoofShape.Region = Nothing
+    End Sub
+
+    ''' <summary>True, wenn die Punkte ein geschlossenes Vieleck bilden, dessen Kanten sich nicht kreuzen.</summary>
+    Public Function IsClosedContourValid(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim n As Integer = p_Punkte.Length
+        For k As Integer = 0 To n - 1
+            Dim a1 As PointF = p_Punkte(k)
+            Dim a2 As PointF = p_Punkte((k + 1) Mod n)
+            For v As Integer = k + 1 To n - 1
+                Dim b1 As PointF = p_Punkte(v)
+                Dim b2 As PointF = p_Punkte((v + 1) Mod n)
+                If Me.isIntersect(a1.X, a1.Y, a2.X, a2.Y, b1.X, b1.Y, b2.X, b2.Y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    Public Function IsRoofPointShiftPossible(ByVal p_Punkte As PointF()) As Boolean
+        Return Me.IsClosedContourValid(p_Punkte)
+    End Function
+
+    ''' <summary>True bei mindestens drei Punkten, von denen keine zwei aufeinanderfolgenden gleich sind.</summary>
+    Public Function CheckRoofPoints(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        For i As Integer = 0 To p_Punkte.Length - 1
+            If p_Punkte(i) = p_Punkte((i + 1) Mod p_Punkte.Length) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>True, wenn das Vieleck eine Flaeche hat (Gausssche Flaechenformel ungleich 0).</summary>
+    Public Function CheckRoofSurface(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim flaeche As Double = 0
+        For i As Integer = 0 To p_Punkte.Length - 1
+            Dim j As Integer = (i + 1) Mod p_Punkte.Length
+            flaeche += CDbl(p_Punkte(i).X) * p_Punkte(j).Y - CDbl(p_Punkte(j).X) * p_Punkte(i).Y
+        Next
+        Return System.Math.Abs(flaeche) / 2 > 0
+    End Function
+
+    Public Function IstDieseCoordinateInPolygon(ByVal p_Punkt As PointF) As Boolean
+        Return m_RoofRegion IsNot Nothing AndAlso m_RoofRegion.IsVisible(p_Punkt)
+    End Function
+
+    ''' <summary>Umriss des Daches aus den Dachpunkten.</summary>
+    Public Function GetDachPfad() As Drawing2D.GraphicsPath
+        Dim pfad As New Drawing2D.GraphicsPath()
+        If m_Points IsNot Nothing AndAlso m_Points.Length >= 3 Then pfad.AddPolygon(m_Points)
+        Return pfad
+    End Function
+
+    ''' <summary>Die Zeichenflaeche ohne die Region.</summary>
+    Public Function GetInvertRegion(ByVal p_Region As Region) As Region
+        Dim umkehrung As New Region(Me.ClientRectangle)
+        umkehrung.Exclude(p_Region)
+        Return umkehrung
+    End Function
+
+    ''' <summary>Von cm auf dem Dach in Pixel der Zeichnung: Massstab und Versatz.</summary>
+    Public Function GetTransformationsMatrix() As Drawing2D.Matrix
+        Return New Drawing2D.Matrix(Me.ScaleFactor, 0, 0, Me.ScaleFactor, m_OffsetXTemp_cm, m_OffsetYTemp_cm)
+    End Function
+
+    ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>
+    Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
+        Dim anteil As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min), 0.0F)
+        anteil = System.Math.Max(0.0F, System.Math.Min(1.0F, anteil))
+        Dim grau As Integer = CInt(64 + anteil * 128)
+        Return Color.FromArgb(128, grau, grau, grau)
+    End Function
+
+    Public Function KeineModuleVorhanden() As Boolean
+        Return m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0
+    End Function
+
+    Public Sub LoescheModule()
+        Me.DeleteAllModule()
+    End Sub
+
+    Public Sub PVmodulUnselectAll()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub RoofPointUnselectAll()
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Selected = False
+        Next
+    End Sub
+
+    Public Sub DachkonstruktionUnselectAll()
+        For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
+            dk.Selected = False
+        Next
+    End Sub
+
+    ''' <summary>Setzt den ausgewaehlten Dachpunkt an die Position (Pixel).</summary>
+    Public Sub SetRoofpointLocation(ByVal p_Position As PointF)
+        If m_SelectedRoofpointID >= 0 AndAlso m_SelectedRoofpointID < Me.RoofpointsControls.Count Then
+            Me.RoofpointsControls(m_SelectedRoofpointID).Location = Point.Round(p_Position)
+        End If
+    End Sub
+
+    ''' <summary>Entfernt den Dachpunkt mit dem Index aus dem Umriss.</summary>
+    Public Sub RemoveRoofPoint(ByVal p_Index As Integer)
+        If m_Points Is Nothing OrElse p_Index < 0 OrElse p_Index >= m_Points.Length Then Exit Sub
+        Dim punkte As New List(Of PointF)(m_Points)
+        punkte.RemoveAt(p_Index)
+        Me.Dacheckpunkte_cm = punkte.ToArray()
+    End Sub
+
+    Public Function RoofAufgewaehlt() As Boolean
+        Return Me.RoofpointSelected
+    End Function
+
+    Public Sub SetDisturbObjectSelected(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+    End Sub
+
+    Public Sub ShowUnselectedDisturbObject(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt die Module aus, deren Flaeche das Markierungsrechteck beruehrt.</summary>
+    Public Sub SelectElementsInMarkRectangle()
+        If m_MarkRectAngleF.IsEmpty Then Exit Sub
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If m_MarkRectAngleF.IntersectsWith(New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height)) Then
+                modul.Selektiert = True
+            End If
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateSelectionStatus()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateModulAuswahl()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ResetObjekteUnterMaus()
+        m_DachkonstruktionUnterMaus = Nothing
+        m_DachobjektUnterMaus = Nothing
+        m_ModulUnterMaus = Nothing
+        m_DachhakenUnterMaus = Nothing
+        m_DachpunktUnterMaus = Nothing
+        m_SchienenUnterMaus = Nothing
+        m_SparrenUnterMaus = Nothing
+        m_PfettenUnterMaus = Nothing
+        m_AnschlussDoseUnterMaus = Nothing
+        m_KabelUnterMaus = Nothing
+        Me.SetElementUnterMaus(Nothing)
+    End Sub
+
+    Public Function ModulfeldGleichModulgroesse(ByVal p_Groesse1 As SizeF, ByVal p_Groesse2 As SizeF) As Boolean
+        Return p_Groesse1 = p_Groesse2
+    End Function
+
+    ''' <summary>Abstand des Moduls zu seinen Nachbarn im Feld (mm).</summary>
+    Public Function ModulfeldDistanz(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
+
+    Public Function GetAbstand_mm(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
+
+
+    ''' <summary>Das Modul mit dem Namen.</summary>
+    Public Function getPVModulByName(ByVal p_Name As String) As Controls.PVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_Name Then Return modul
+        Next
+        Return Nothing
+    End Function
+
+    Public Sub selectiereAllePVModules()
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            modul.Selektiert = True
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub clearDachobject()
+        Me.ListeStoerObjekte.Clear()
+    End Sub
+
+    Public Sub clearVerschattung()
+        If m_arrSchatten IsNot Nothing Then m_arrSchatten.Clear()
+    End Sub
+
+    ''' <summary>Leert die Listen der Module, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
+    Public Sub clearLists()
+        Me.ListePVModule.Clear()
+        Me.ListeDachkonstruktion.Clear()
+        Me.listeQuerlattung.Clear()
+        Me.ListeSchienen.Clear()
+        Me.RafterPoints.Clear()
+        Me.ListeBuegel.Clear()
+        Me.ListeVerblechungen.Clear()
+        Me.listeAnschlussDosenPVModul.Clear()
+        Me.listeKabel.Clear()
+    End Sub
+
+    Public Function getAnzahlKabel() As Integer
+        Return Me.listeKabel.Count
+    End Function
+
+    Public Sub deleteKabel(ByVal p_Kabel As Controls.Kabel, ByVal p_NeuZeichnen As Boolean)
+        If p_Kabel Is Nothing Then Exit Sub
+        Me.listeKabel.Remove(p_Kabel)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub deleteSelectedKabel(ByVal p_NeuZeichnen As Boolean)
+        For Each kabel As Controls.Kabel In Me.getSelectedKabel()
+            Me.listeKabel.Remove(kabel)
+        Next
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        If Not listeSelectiereAnschlussDosen.Contains(p_Dose) Then listeSelectiereAnschlussDosen.Add(p_Dose)
+        p_Dose.Selected = True
+    End Sub
+
+    Public Sub entferneAnschlussDoseAusSelektion(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        listeSelectiereAnschlussDosen.Remove(p_Dose)
+        p_Dose.Selected = False
+    End Sub
+
+    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+    End Sub
+
+    Public Sub deselectAnschlussDose(ByVal p_Dose As Controls.AnschlussDosePVModul, ByVal p_NeuZeichnen As Boolean)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel je cm der Zeichnung.</summary>
+    Public Function getPixelProsm_x() As Single
+        Return Me.ScaleFactor
+    End Function
+
+    ''' <summary>Strecke in Pixel als cm, auf eine Nachkommastelle gerundet.</summary>
+    Public Function cm_pro_Pixel(ByVal p_Pixel As Single) As Single
+        Return CSng(System.Math.Round(p_Pixel / Me.ScaleFactor, 1))
+    End Function
 
 End Class
