@@ -46,7 +46,7 @@ Partial Public Class RoofElemente
                         If pc.isSelected Then
                             ' The sender's unit must sit at a different Left/Top than the target's
                             ' unit, so the target's own unit is never picked.
-                            If pc.parentRect.Left <> momModulEmpfaenger.parentRect.Left OrElse pc.parentRect.Top <> momModulEmpfaenger.parentRect.Top Then
+                            If pc.parentRect.Left_cm <> momModulEmpfaenger.parentRect.Left_cm OrElse pc.parentRect.Top_cm <> momModulEmpfaenger.parentRect.Top_cm Then
                                 p_sender = pc
                                 Exit For
                             End If

@@ -118,13 +118,14 @@ Partial Class Dachobjekt
 
     Public Property DisturbObjektType As Global.Galnelio.Dachzeichnung.enumDisturbObjektType
 
-    Public Function getDisturObjekt(ByVal p1 As Boolean) As Object
-        Return Nothing
+    ''' <summary>The obstacle's data (getData under the name the drawing uses).</summary>
+    Public Function getDisturObjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
     End Function
 
-    Public Property getRelativeFormOriginCenterX As Object
+    Public Property getRelativeFormOriginCenterX As Single
 
-    Public Property getRelativeFormOriginCenterY As Object
+    Public Property getRelativeFormOriginCenterY As Single
 
     Public Property WidthInUnit As Object
 
@@ -134,7 +135,7 @@ Partial Class Dachobjekt
 
     Public Property ObjectHeightInUnit As Object
 
-    Public Property LocationRelativeToFormOriginInUnit As Object
+    Public Property LocationRelativeToFormOriginInUnit As PointF
 
     Public Sub moveRelative(ByVal p1 As Single, ByVal p2 As Single)
     End Sub

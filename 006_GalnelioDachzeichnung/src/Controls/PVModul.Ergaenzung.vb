@@ -269,13 +269,21 @@ Partial Class PVModul
 
     Public Property setSelected As Boolean
 
-    Public Property parentRect As Object
+    ''' <summary>The generator unit the module belongs to (PvGeneratorEinheit under the name the drawing uses).</summary>
+    Public Property parentRect As IGeneratorEinheit
+        Get
+            Return Me.PvGeneratorEinheit
+        End Get
+        Set(ByVal value As IGeneratorEinheit)
+            Me.PvGeneratorEinheit = value
+        End Set
+    End Property
 
     Public Property fi_internNumberWR As Integer
 
     Public Property StrangNummer As Object
 
-    Public Property coordUnscaled As Object
+    Public Property coordUnscaled As PointF
 
     ' MIXED
     Public Function GetGraphicsPath(Optional ByVal p1 As Object = Nothing, Optional ByVal p2 As Object = Nothing) As System.Drawing.Drawing2D.GraphicsPath
@@ -501,7 +509,7 @@ Partial Class PVModul
 
     Public Property Modul As Integer
 
-    Public Property Spalte As Object
+    Public Property Spalte As Integer
 
 
 End Class
