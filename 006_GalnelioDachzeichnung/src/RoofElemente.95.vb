@@ -109,7 +109,7 @@ Partial Public Class RoofElemente
         End If
         Dim tmp_primaryKeysOfShadows As New List(Of String)
         For Each iSh As IShady In tmp_shadows
-            tmp_primaryKeysOfShadows.Add(iSh.getIShadyID)
+            tmp_primaryKeysOfShadows.Add(iSh.getShadyID)
         Next
         Dim i As Integer
         ' The loop runs backwards so RemoveAt does not shift entries that have not been checked

@@ -4,6 +4,15 @@ Namespace Controls
 
 Partial Class AnschlussDosePVModul
 
+    Public Property KabelIDEingang As Integer
+
+    Public Property KabelIDAusgang As Integer
+
+    ''' <summary>Builds the box's context menu for the current mode.</summary>
+    Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
+    End Sub
+
         Public Sub New()
             MyBase.New()
         End Sub

@@ -4,6 +4,25 @@ Namespace Controls
 
 Partial Class Dachkonstruktion
 
+        ''' <summary>Upper corner of the element in cm (where the data's corners start from).</summary>
+        Public Property EckpunktOben As PointF
+
+        ''' <summary>The element's size in cm (Size_cm under the name the drawing uses).</summary>
+        Public Property Size As SizeF
+            Get
+                Return Me.Size_cm
+            End Get
+            Set(ByVal value As SizeF)
+                Me.Size_cm = value
+            End Set
+        End Property
+
+        Public Property mHeight_mm As Single
+
+        Public Property mWidth_mm As Single
+
+        Public Property parentRoof As UserRoofComplete
+
         Public Sub New()
             MyBase.New()
         End Sub

@@ -4,6 +4,14 @@ Namespace Controls
 
 Partial Class Kabel
 
+    ''' <summary>The last two points of the cable's course (where it ends), in drawing order.</summary>
+    Public ReadOnly Property m_PunkteKabelEnde As List(Of PointF)
+        Get
+            If m_listeVerlaufKabel Is Nothing Then Return Nothing
+            Return m_listeVerlaufKabel.Skip(Math.Max(0, m_listeVerlaufKabel.Count - 2)).ToList()
+        End Get
+    End Property
+
     Public Sub New()
         MyBase.New()
     End Sub
