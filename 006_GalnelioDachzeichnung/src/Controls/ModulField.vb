@@ -76,7 +76,7 @@ Public Class ModulField
     Get
       ' The default name is built on first read and then kept, so a later change of ID does not
       ' rename the field. Setting an empty name makes it rebuild on the next read.
-      If String.IsNullOrEmpty(m_FeldName) Then m_FeldName = $"{Translations.cdModulfeld}{ID}"
+      If String.IsNullOrEmpty(m_FeldName) Then m_FeldName = $"{Global.Galnelio.Sprache.Sprache.getText(Global.Galnelio.Sprache.Schluessel.MODULFELD)}{ID}"
       Return m_FeldName
     End Get
     Set(value As String)

@@ -51,7 +51,7 @@ Namespace Controls
 
             Dim mi As New Menue.MenuItem()
             mi.Name = "PfetteRemove"
-            mi.TextKey = LanguageStrings.DeleteRoofbeam
+            mi.TextKey = Global.Galnelio.Sprache.Schluessel.DeleteRoofbeam
             cnmRoofbeam.MenuItems.Add(mi)
             mi.Visible = False
             ' This entry and "removerafter" share the toggle handler. Which of them is shown
@@ -60,7 +60,7 @@ Namespace Controls
 
             Dim rafterremove As New Menue.MenuItem
             rafterremove.Name = "removerafter"
-            rafterremove.TextKey = LanguageStrings.DeleteRafter
+            rafterremove.TextKey = Global.Galnelio.Sprache.Schluessel.DeleteRafter
             cnmRoofbeam.MenuItems.Add(rafterremove)
             rafterremove.Visible = True
             AddHandler rafterremove.Click, AddressOf Roofbeam_DoubleClick

@@ -44,7 +44,7 @@ Namespace Controls
                 If m_FeldName Is Nothing OrElse m_FeldName = "" Then
                     ' The generated name is stored on first read, so a later ID change does not
                     ' rename it. Setting it to an empty string regenerates it.
-                    m_FeldName = Lang.xlf.FELD & ID
+                    m_FeldName = Global.Galnelio.Sprache.Sprache.getText(Global.Galnelio.Sprache.Schluessel.FELD) & ID
                 End If
                 Return m_FeldName
             End Get

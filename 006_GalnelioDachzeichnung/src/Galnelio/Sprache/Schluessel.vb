@@ -19,6 +19,10 @@ Namespace Global.Galnelio.Sprache
         Public Const EVENT_STRANGVERSCHALTUNG_KABEL_SELEKTIEREN As String = "EVENT_STRANGVERSCHALTUNG_KABEL_SELEKTIEREN"
         Public Const STRANGVERSCHALTUNG_HORIZONTALE_VERSCHALTUNG As String = "STRANGVERSCHALTUNG_HORIZONTALE_VERSCHALTUNG"
         Public Const STRANGVERSCHALTUNG_VERTIKALE_VERSCHALTUNG As String = "STRANGVERSCHALTUNG_VERTIKALE_VERSCHALTUNG"
+        Public Const DeleteRafter As String = "DeleteRafter"
+        Public Const DeleteRoofbeam As String = "DeleteRoofbeam"
+        Public Const FELD As String = "FELD"
+        Public Const MODULFELD As String = "MODULFELD"
     End Class
 
 End Namespace
