@@ -100,7 +100,7 @@ Partial Public Class PVModul
                 End If
             ElseIf Me.IsModuleSelect Then
                 Me.IsModuleSelect = False
-            ElseIf (parentRoofElemente.AnzahlMakierterModule = 1 OrElse (parentRoofElemente.AnzahlMakierterModule = 2 AndAlso Me.ParentGeneratorEinheit IsNot Nothing AndAlso DirectCast(Me.ParentGeneratorEinheit, IGeneratorEinheit).PV_Module IsNot Nothing AndAlso DirectCast(Me.ParentGeneratorEinheit, IGeneratorEinheit).PV_Module.LeistungsAbmessungen = 2)) AndAlso parentRoofElemente.anzahlUrspruenglichMakierterModule <= 0 Then
+            ElseIf (parentRoofElemente.AnzahlMakierterModule = 1 OrElse (parentRoofElemente.AnzahlMakierterModule = 2 AndAlso Me.ParentGeneratorEinheit IsNot Nothing AndAlso DirectCast(Me.ParentGeneratorEinheit, IGeneratorEinheit).PV_Module IsNot Nothing AndAlso DirectCast(Me.ParentGeneratorEinheit, IGeneratorEinheit).PV_Module.Count = 2)) AndAlso parentRoofElemente.anzahlUrspruenglichMakierterModule <= 0 Then
                 Me.IsModuleSelect = True
                 parentRoofElemente.TauscheModule(Me.ModulID, True)
             ElseIf parentRoofElemente.AnzahlMakierterModule > 1 AndAlso parentRoofElemente.anzahlUrspruenglichMakierterModule <= 0 Then
