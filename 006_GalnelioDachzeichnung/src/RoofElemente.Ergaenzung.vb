@@ -102,9 +102,9 @@ Partial Public Class RoofElemente
     Public Sub BereiteStrangverschaltungVor()
     End Sub
 
-    Public Property Bitmap_Sel As SizeF
+    Public Property Bitmap_Sel As Bitmap
 
-    Public Property Bitmap As SizeF
+    Public Property Bitmap As Bitmap
 
     Public Property BlechAbstand_mm As Single
 

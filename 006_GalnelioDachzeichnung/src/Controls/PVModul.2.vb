@@ -79,7 +79,7 @@ Namespace Controls
                     ' panels end up with the control's dimensions exchanged.
                     image1.RotateFlip(RotateFlipType.Rotate90FlipNone)
                 Else
-                    grafic1.DrawImage(CType(Me, RoofElement).getDrawing2D, 0, 0, image1.Width, image1.Height)
+                    grafic1.DrawImage(Me.getDrawing2D, 0, 0, image1.Width, image1.Height)
                     If Me.IsSelectable = True Then
                         grafic1.DrawRectangle(m_Penseleted, New Rectangle(New Point(1, 1), New Size(CInt(Me.Width - m_Penseleted.Width), CInt(Me.Height - m_Penseleted.Width))))
 
@@ -87,9 +87,9 @@ Namespace Controls
                 End If
 
                 'Nun kommt noch der Fall dass wir im GestellE Modus sind
-                Dim imageSel As Bitmap = CType(Me, RoofElement).Bitmap_Sel
+                Dim imageSel As Bitmap = Me.Bitmap_Sel
                 If imageSel IsNot Nothing Then
-                    CType(Me, RoofElement).Bitmap_Sel = Nothing
+                    Me.Bitmap_Sel = Nothing
                 End If
 
                 If parentRoofElemente.parentRoof.X_Obj IsNot Nothing Then
@@ -112,12 +112,12 @@ Namespace Controls
 
                 'malen des Mittelpunktes für die Gravition-schräge 
                 If parentRoofElemente.parentRoof.PVAusrichtung = enumPVAusrichtung.Süd Then
-                    If DirectCast(Me, RoofElement).gFKategorie = enumGFKategorie.Undefiniert Then grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
+                    If Me.gFKategorie = enumGFKategorie.Undefiniert Then grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
                     grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
                 Else
                     ' For other orientations, the 5x5 marker at the lower left appears only for
                     ' the undefined category.
-                    If DirectCast(Me, RoofElement).gFKategorie = enumGFKategorie.Undefiniert Then grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
+                    If Me.gFKategorie = enumGFKategorie.Undefiniert Then grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
                 End If
 
 
@@ -142,7 +142,7 @@ Namespace Controls
             Catch ex As Exception
                 ' Drawing errors are logged and swallowed, so a failed redraw never reaches the
                 ' caller.
-                CalleRoHelferlein.LogException(ex)
+                ERW.Log.WriteLog(ex.ToString())
                 'und malen irgendwelche Rechtecke drauf
                 Me.CreateGraphics()
             End Try

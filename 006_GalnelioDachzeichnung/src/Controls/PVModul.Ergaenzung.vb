@@ -4,6 +4,36 @@ Namespace Controls
 
 Partial Class PVModul
 
+    ''' <summary>The module's drawn width; setting it sets the width of Size_cm.</summary>
+    Public Shadows Property Width As Integer
+        Get
+            Return MyBase.Width
+        End Get
+        Set(ByVal value As Integer)
+            Me.Size_cm = New SizeF(value, Me.Size_cm.Height)
+        End Set
+    End Property
+
+    ''' <summary>The module's drawn height; setting it sets the height of Size_cm.</summary>
+    Public Shadows Property Height As Integer
+        Get
+            Return MyBase.Height
+        End Get
+        Set(ByVal value As Integer)
+            Me.Size_cm = New SizeF(Me.Size_cm.Width, value)
+        End Set
+    End Property
+
+    ''' <summary>The module's own picture, drawn under the frame.</summary>
+    Public Function getDrawing2D() As Image
+        Return Me.getImage()
+    End Function
+
+    ''' <summary>The module's picture in the rack-system selection, if one is kept.</summary>
+    Public Property Bitmap_Sel As Bitmap
+
+    Public Property gFKategorie As enumGFKategorie = enumGFKategorie.Undefiniert
+
     Public Sub New()
         MyBase.New()
     End Sub
