@@ -792,9 +792,7 @@ Partial Public Class RoofElemente
     Public Sub StrangverschaltungAktualisieren()
     End Sub
 
-    Public Property StrangverschaltungAnschlussDosenAuswahl As Object
 
-    Public Property StrangverschaltungKabelAuswahl As Object
 
     Public Function StrangverschaltungMoeglich() As Boolean
         Return False
@@ -2679,5 +2677,19 @@ Partial Public Class RoofElemente
     Public Sub VerschattungAktualisieren(ByVal p_Zeichnungsgroesse As Object)
         Me.Invalidate()
     End Sub
+
+
+    ''' <summary>Das in einem Menue der Strangverschaltung ausgewaehlte Element.</summary>
+    Public Class ElementAuswahl
+        Public Property Ausgewaehlt As Object
+
+        Public Sub SetAuswahl(ByVal p_Element As Object)
+            Me.Ausgewaehlt = p_Element
+        End Sub
+    End Class
+
+    Public Property StrangverschaltungAnschlussDosenAuswahl As New ElementAuswahl()
+
+    Public Property StrangverschaltungKabelAuswahl As New ElementAuswahl()
 
 End Class

@@ -139,7 +139,7 @@ Partial Class UserRoofComplete
     Private m_ColorRoofPointUnSelected As System.Drawing.Color
     Private m_ColorRoofPointSelected As System.Drawing.Color
     Private m_listOfErrorTextKeys As System.Collections.Generic.List(Of String)
-    Private m_datenZeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung
+    Private m_datenZeichnung As New Galnelio.Dachzeichnung.Data.Dachzeichnung
     Private m_Graphics As System.Drawing.Graphics
     Private m_ModusKabelZeichnen As enumModusKabelZeichnen
     Private m_VerwerfeModuleUndStoerobjekteBeimNeuZeichnen As Boolean
