@@ -661,7 +661,6 @@ Partial Public Class RoofElemente
 
 
 
-    Public Property RoofShape As Control
 
     Public Property RoofTop As RectangleF
 
@@ -2214,14 +2213,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    ''' <summary>Zeigt oder verbirgt die Dachpunkte.</summary>
-    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
-        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
-            punkt.Visible = p_Sichtbar
-        Next
-        Me.RoofpointsSet = p_Sichtbar
-        Me.Invalidate()
-    End Sub
 
     Public Sub ClearRoofShape()
         If Me.RoofShape IsNot Nothing Then Me.RoofShape.Region = Nothing
@@ -2691,5 +2682,37 @@ Partial Public Class RoofElemente
     Public Property StrangverschaltungAnschlussDosenAuswahl As New ElementAuswahl()
 
     Public Property StrangverschaltungKabelAuswahl As New ElementAuswahl()
+
+
+    ''' <summary>
+    ''' Legt die Dachpunkte neu an, wenn ihre Zahl nicht zu den Eckpunkten passt, und zeigt oder
+    ''' verbirgt sie.
+    ''' </summary>
+    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
+        If m_Points IsNot Nothing AndAlso Me.RoofpointsControls.Count <> m_Points.Length Then
+            m_RoofpointsControls.Clear()
+            For i As Integer = 0 To m_Points.Length - 1
+                Dim punkt As New Controls.Roofpoint()
+                punkt.ID = i
+                punkt.parentRoofElemente = Me
+                ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
+                punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
+                punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm))
+                Me.AddRoofPoint(punkt)
+            Next
+        End If
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Visible = p_Sichtbar
+        Next
+        Me.RoofpointsSet = p_Sichtbar
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Die Bildebene des Daches, die auf den Umriss des Daches beschnitten wird.</summary>
+    Public ReadOnly Property RoofShape As Control
+        Get
+            Return Me.PictureBoxDach
+        End Get
+    End Property
 
 End Class

@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Windows.Forms
 Imports System.IO
 Imports System.Xml.Serialization
 Imports Galnelio.Dachzeichnung
@@ -12,7 +13,8 @@ Public Class UserRoofCompleteTest
     ' the same 4 corners and the same 2 x 3 = 6 modules.
     <Fact>
     Public Sub Dach_Modulfeld_XmlSpeichernUndLesen()
-        Using dach As New UserRoofComplete()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
             Dim daten As New Dachzeichnung()
             daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
                 New RoofPoint(0, "", New PointF(0, 0)),
@@ -37,9 +39,13 @@ Public Class UserRoofCompleteTest
 
             Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
 
+            System.IO.File.WriteAllText("/tmp/h6a_dbg.txt", String.Format("rpc={0} eck={1} pts={2} pv={3}", dach.RoofElemente1.RoofpointsControls.Count, gespeichert.ListeDachEckpunkte.Count, If(dach.RoofElemente1.Dacheckpunkte_cm Is Nothing, -1, dach.RoofElemente1.Dacheckpunkte_cm.Length), gespeichert.ListePVModule.Count))
+            Assert.Equal(6, gespeichert.ListePVModule.Count)
+
             Dim serializer As New XmlSerializer(GetType(Dachzeichnung))
             Dim text As New StringWriter()
             serializer.Serialize(text, gespeichert)
+            System.IO.File.WriteAllText("/tmp/h6a_dach.xml", text.ToString())
             Dim gelesen As Dachzeichnung = DirectCast(serializer.Deserialize(New StringReader(text.ToString())), Dachzeichnung)
 
             Assert.Equal(4, gelesen.ListeDachEckpunkte.Count)

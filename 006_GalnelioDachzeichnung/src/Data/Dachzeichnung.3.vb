@@ -114,10 +114,10 @@ Partial Public Class Dachzeichnung
 
         ' Liste der Punkte auf der Grundflaeche
         If Not (IsNothing(m_listeDachEckpunkte)) Then
-            p_writer.WriteStartElement("ListeEckpunkte")
-            ' Corner points are written in list order, each under its own Item element.
+            p_writer.WriteStartElement("ListeDachEckpunkte")
+            ' Corner points are written in list order, each under its own RoofPoint element.
             For Each i As RoofPoint In m_listeDachEckpunkte
-                p_writer.WriteStartElement("Item")
+                p_writer.WriteStartElement("RoofPoint")
                 i.writeXML(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -130,9 +130,9 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_listeDachEckpunkteOhneAusrichtungFuerFlachdach)) Then
             ' This is a second, separate set of flat roof corner points. It is saved alongside the
             ' first set, not in place of it.
-            p_writer.WriteStartElement("ListeEckpunkteOhneAusrichtungFuerFlachdach")
+            p_writer.WriteStartElement("listeDachEckpunkteOhneAusrichtungFuerFlachdach")
             For Each i As RoofPoint In m_listeDachEckpunkteOhneAusrichtungFuerFlachdach
-                p_writer.WriteStartElement("Item")
+                p_writer.WriteStartElement("RoofPoint")
                 i.writeXML(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -155,7 +155,7 @@ Partial Public Class Dachzeichnung
         m_writeToXml(p_writer, "ModulAusrichtungHochkant", m_ModulAusrichtungHochkant.ToString)
 
         ' Modulbild
-        m_writeToXml(p_writer, "ModulBild", m_ModulBild.ToString)
+        m_writeToXml(p_writer, "ModulBild", Global.Galnelio.Helper.XML.ImageToXMLString(m_ModulBild))
 
         ' Hochsicken anzeigen ?
         m_writeToXml(p_writer, "HochsickenAnzeigen", m_HochsickenAnzeigen.ToString)
