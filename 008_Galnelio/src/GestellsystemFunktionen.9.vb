@@ -101,7 +101,7 @@ Partial Module GestellsystemFunktionen
     ''' <remarks>Flächen sind die von den Schienen belegten Rechtecke!!!! Nicht zu verwechseln mit dem Bereich. Gerechnet wird nur mit den Haken, die auch in den Schienen sind.</remarks>
     Public Function getAuslastungBfmModulTheoretisch(p_hakenProQm As Decimal, p_abstandBfm_m As Decimal, p_abstandGrundschienen_m As Decimal,
                                                      p_ModulLaenge_m As Decimal, p_ModulBreite_m As Decimal, p_Klemmabstand_m As Decimal,
-                                                      p_anzSchienenLagen As Integer, p_moduleHochkant As Boolean, p_kurzeSeiteGeklemmt As Boolean, p_Dachkonstruktion As Dachkonstruktion) As Double
+                                                      p_anzSchienenLagen As Integer, p_moduleHochkant As Boolean, p_kurzeSeiteGeklemmt As Boolean, p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Double
         Dim l_maxLaenge_m, l_maxbreite_m As Decimal
         Dim l_modulReihen, l_moduleProSchiene, l_anzSchienen As Integer
         Dim l_BreiteBereichNotwendig As Boolean
@@ -127,7 +127,7 @@ Partial Module GestellsystemFunktionen
         l_BreiteBereichNotwendig = True
         If p_anzSchienenLagen Mod 2 = 0 Then
             l_BreiteBereichNotwendig = Not p_moduleHochkant
-        ElseIf p_Dachkonstruktion = Dachkonstruktion.PFETTENDACH Then
+        ElseIf p_Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
             l_BreiteBereichNotwendig = False
             If p_moduleHochkant = True Then
                 ' p_kurzeSeiteGeklemmt is ByVal, so this override stays inside this call. It
