@@ -69,7 +69,7 @@ Namespace Data
             ' Several cases accept more than one spelling or letter case of the same element.
             ' Select Case compares names exactly, so each accepted form must be listed.
             Select Case p_reader.Name
-                Case "ZeichnungID"
+                Case "ZeichnungID", "ID"
                     m_ID = Helper.Tool.CastHelper.CastToInt32(p_reader.ReadElementContentAsString(), 0)
                 Case "Name"
                     ' An empty element is only stepped over, so m_Name keeps its earlier value
@@ -94,9 +94,9 @@ Namespace Data
                 Case "Languedo"
                     Languedo = Helper.Tool.CastHelper.CastToInt32(p_reader.ReadElementContentAsString(), 0)
                 ' Both spellings load into the same field, so either form of the file is accepted.
-                Case "Dachneigung_Grad", "Dachneigung"
+                Case "Dachneigung_Grad", "Dachneigung", "DachNeigung_grad"
                     m_DachNeigung_grad = Helper.Tool.CastHelper.CastToInt32(p_reader.ReadElementContentAsString(), 0)
-                Case "Ausrichtung_Grad", "Ausrichtung"
+                Case "Ausrichtung_Grad", "Ausrichtung", "Ausrichtung_grad"
                     m_Ausrichtung_grad = Helper.Tool.CastHelper.CastToInt32(p_reader.ReadElementContentAsString(), 0)
                 ' Known but ignored elements are consumed with Skip, including any children. This
                 ' keeps them out of Case Else, which would report them as unknown.
@@ -161,14 +161,14 @@ Namespace Data
                     Else
                         Dachkonstruktionsart = Galnelio.Typ.Dachkonstruktion.PFETTENDACH
                     End If
-                Case "Dehnungsfuge"
+                Case "Dehnungsfuge", "ListeDehnungsfuge"
                     m_Dehnungsfuge = New Dehnungsfuge
                     m_Dehnungsfuge.ReadXml(p_reader)
                 Case "Wartungsgang"
                     m_Wartungsgang = New Wartungsgang
                     m_Wartungsgang.ReadXml(p_reader)
 
-                Case "ListeDachEckpunkte", "listeDachEckpunkte"
+                Case "ListeDachEckpunkte", "listeDachEckpunkte", "ListeEckpunkte"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -187,7 +187,7 @@ Namespace Data
                         While Not (p_reader.Name = l_endEkt And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "DachEckpunkt", "RoofPoint"
+                                    Case "DachEckpunkt", "RoofPoint", "Item"
                                         l_currentCornerRoofPoint = New RoofPoint
                                         ' RoofPoint.ReadXml must consume its whole element, or the
                                         ' loop would see the same entry again.
@@ -210,7 +210,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeDachEckpunkteOhneAusrichtungFuerFlachdach"
+                Case "listeDachEckpunkteOhneAusrichtungFuerFlachdach", "ListeEckpunkteOhneAusrichtungFuerFlachdach"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -221,7 +221,7 @@ Namespace Data
                         While Not (p_reader.Name = l_Flachdach_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "DachEckpunkt", "RoofPoint"
+                                    Case "DachEckpunkt", "RoofPoint", "Item"
                                         l_nextCornerRoofPoint = New RoofPoint
                                         l_nextCornerRoofPoint.ReadXml(p_reader)
                                         m_listeDachEckpunkteOhneAusrichtungFuerFlachdach.Add(l_nextCornerRoofPoint)
@@ -237,16 +237,16 @@ Namespace Data
                     End If
 
                 Case "RandLinks_m"
-                    ' CSng parses with the current culture, so the decimal separator written in
+                    ' CDbl parses with the current culture, so the decimal separator written in
                     ' the file must match it. Empty or non-numeric text throws
                     ' InvalidCastException instead of falling back to a default.
-                    m_RandLinks_m = CSng(p_reader.ReadElementContentAsString())
+                    m_RandLinks_m = CDbl(p_reader.ReadElementContentAsString())
                 Case "RandOben_m"
-                    m_RandOben_m = CSng(p_reader.ReadElementContentAsString())
+                    m_RandOben_m = CDbl(p_reader.ReadElementContentAsString())
                 Case "RandRechts_m"
-                    m_RandRechts_m = CSng(p_reader.ReadElementContentAsString())
+                    m_RandRechts_m = CDbl(p_reader.ReadElementContentAsString())
                 Case "RandUnten_m"
-                    m_RandUnten_m = CSng(p_reader.ReadElementContentAsString())
+                    m_RandUnten_m = CDbl(p_reader.ReadElementContentAsString())
                 Case "ModulAusrichtungHochkant"
                     m_ModulAusrichtungHochkant = Helper.Tool.CastHelper.CastToBoolean(p_reader.ReadElementContentAsString())
                 Case "ModulBild"
@@ -288,7 +288,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextModuleGroupPVGenEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "PVModul", "PVModule"
+                                    Case "PVModul", "PVModule", "Item"
                                         ' Entries named either "PVModul" or "PVModule" inside the
                                         ' list are always created as plain PVModul. The Type
                                         ' attribute is honoured only for the single top-level
@@ -307,7 +307,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "ListePvGeneratoreinheiten"
+                Case "ListePvGeneratoreinheiten", "ListePvGeneratorEinheiten"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -377,7 +377,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextModulfeld_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Modulfeld", "Modulfield"
+                                    Case "Modulfeld", "Modulfield", "Item"
                                         l_newModulfield = New Modulfield
                                         l_newModulfield.ReadXml(p_reader)
                                         m_listeModulfelder.Add(l_newModulfield)
@@ -405,7 +405,7 @@ Namespace Data
                                 Select Case p_reader.Name
                                     ' Only entries named "ZMF" are kept; any other child is
                                     ' dropped.
-                                    Case "ZMF"
+                                    Case "ZMF", "Item"
                                         l_newZusammengefasstesModulFeld = New ZusammengefasstesModulfeld
                                         l_newZusammengefasstesModulFeld.ReadXml(p_reader)
                                         m_ListeZusammengefassteModulfelder.Add(l_newZusammengefasstesModulFeld)
@@ -427,7 +427,7 @@ Namespace Data
                 Case "Bildname"
                     p_reader.Skip()
 
-                Case "ListeDacharten"
+                Case "ListeDacharten", "ListeDachkonstruktion"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -438,7 +438,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextRoofconstruction_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Dachkonstruktion"
+                                    Case "Dachkonstruktion", "Item"
                                         l_NewRoofconstruction = New Dachkonstruktion
                                         l_NewRoofconstruction.ReadXml(p_reader)
                                         m_listeDachkonstruktion.Add(l_NewRoofconstruction)
@@ -464,7 +464,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextRail_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Schiene", "Rail"
+                                    Case "Schiene", "Rail", "Item"
                                         l_NewRail = New Rail
                                         l_NewRail.ReadXml(p_reader)
                                         m_listeSchienen.Add(l_NewRail)
@@ -479,7 +479,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "Dachobjekte", "listeDachobjekte", "ListeDachobjekte"
+                Case "Dachobjekte", "listeDachobjekte", "ListeDachobjekte", "Listedachobjekte"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -528,7 +528,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeSchatten"
+                Case "listeSchatten", "ListeSchatten"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -539,7 +539,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextShadow_EKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Schatten"
+                                    Case "Schatten", "Item"
                                         l_newShadow = New Shadow
                                         l_newShadow.ReadXml(p_reader)
                                         m_listeSchatten.Add(l_newShadow)
@@ -568,7 +568,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextRafterPoint_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "RafterPoint"
+                                    Case "RafterPoint", "Item"
                                         l_newRafterPoint = New RafterPoint
                                         l_newRafterPoint.ReadXml(p_reader)
                                         m_listeDachhaken.Add(l_newRafterPoint)
@@ -583,7 +583,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeAnschlussDosenPVModul", "ListeAnschlussDosenPVModul"
+                Case "listeAnschlussDosenPVModul", "ListeAnschlussDosenPVModul", "ListeAnschlussDosenPVModule"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -594,7 +594,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextAnschlussDosePVModul_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "AnschlussDosePVModul"
+                                    Case "AnschlussDosePVModul", "Item"
                                         l_newAnschlussDosePVModul = New AnschlussDosePVModul
                                         l_newAnschlussDosePVModul.ReadXml(p_reader)
                                         m_listeAnschlussDosenPVModul.Add(l_newAnschlussDosePVModul)
@@ -609,7 +609,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeKabelZwischenAnschlussDosenPVModul", "ListeKabelZwischenAnschlussDosenPVModul"
+                Case "listeKabelZwischenAnschlussDosenPVModul", "ListeKabelZwischenAnschlussDosenPVModul", "ListeKabelZwischenAnschlussDosenPVModule"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -620,7 +620,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextCable_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Kabel"
+                                    Case "Kabel", "Item"
                                         l_newKabel = New Kabel
                                         l_newKabel.ReadXml(p_reader)
                                         m_listeKabelZwischenAnschlussDosenPVModul.Add(l_newKabel)
@@ -635,7 +635,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "Querlattung"
+                Case "Querlattung", "ListeQuerlattung"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -649,7 +649,7 @@ Namespace Data
                                     ' Querlattung entries are named "Konstruktion", not
                                     ' "Dachkonstruktion" as in ListeDacharten, although both hold
                                     ' Dachkonstruktion objects.
-                                    Case "Konstruktion"
+                                    Case "Konstruktion", "Item"
                                         l_next_dachkonstruktion = New Dachkonstruktion
                                         l_next_dachkonstruktion.ReadXml(p_reader)
                                         m_Querlattung.Add(l_next_dachkonstruktion)
@@ -664,7 +664,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeBuegel"
+                Case "listeBuegel", "ListeGroesseBuegel"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -675,7 +675,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextBuegel_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Buegel"
+                                    Case "Buegel", "Item"
                                         l_newBuegel = New Buegel
                                         l_newBuegel.ReadXml(p_reader)
                                         m_Buegel.Add(l_newBuegel)
@@ -690,7 +690,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "listeVerblechungen"
+                Case "listeVerblechungen", "ListeVerblechungen"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -701,7 +701,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextVerblechung_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Verblechung"
+                                    Case "Verblechung", "Item"
                                         l_verblech = New Verblechung
                                         l_verblech.ReadXml(p_reader)
                                         m_Verblechungen.Add(l_verblech)
@@ -744,7 +744,7 @@ Namespace Data
                         p_reader.ReadEndElement()
                     End If
 
-                Case "ListOfErrorTextKeys", "ListeFehlerTextKeys"
+                Case "ListOfErrorTextKeys", "ListeFehlerTextKeys", "ListeFehlermeldungenIDs"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else

@@ -155,7 +155,7 @@ Partial Public Class Dachzeichnung
         m_writeToXml(p_writer, "ModulAusrichtungHochkant", m_ModulAusrichtungHochkant.ToString)
 
         ' Modulbild
-        m_writeToXml(p_writer, "ModulBild", m_ModulBild.ToString)
+        m_writeToXml(p_writer, "ModulBild", Helper.XML.ImageToXMLString(m_ModulBild))
 
         ' Hochsicken anzeigen ?
         m_writeToXml(p_writer, "HochsickenAnzeigen", m_HochsickenAnzeigen.ToString)

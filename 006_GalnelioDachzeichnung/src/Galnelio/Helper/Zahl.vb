@@ -1,13 +1,13 @@
 Namespace Global.Galnelio.Helper
 
     ''' <summary>
-    ''' Numbers as the drawing's XML holds them: culture-independent text, read back by
-    ''' Helper.Tool.CastHelper.
+    ''' Numbers as the drawing's XML holds them: text in the current culture, as the drawing reads
+    ''' them back (CSng/CDbl).
     ''' </summary>
     Public Module Zahl
 
         Public Function GetZahlAlsStr(ByVal p_Zahl As Object) As String
-            Return System.Convert.ToString(p_Zahl, System.Globalization.CultureInfo.InvariantCulture)
+            Return System.Convert.ToString(p_Zahl)
         End Function
 
 

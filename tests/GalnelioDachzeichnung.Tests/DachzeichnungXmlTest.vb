@@ -1,0 +1,81 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Xml
+Imports Galnelio.Dachzeichnung.Data
+Imports Xunit
+
+Public Class DachzeichnungXmlTest
+
+    Private Shared Function Speichern(p_Zeichnung As Dachzeichnung) As String
+        Dim text As New StringWriter()
+        Using writer As XmlWriter = XmlWriter.Create(text)
+            writer.WriteStartElement("Dachzeichnung")
+            p_Zeichnung.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Return text.ToString()
+    End Function
+
+    Private Shared Function Lesen(p_Xml As String) As Dachzeichnung
+        Dim gelesen As New Dachzeichnung()
+        Using reader As XmlReader = XmlReader.Create(New StringReader(p_Xml))
+            reader.MoveToContent()
+            gelesen.ReadXml(reader)
+        End Using
+        Return gelesen
+    End Function
+
+    ''' <summary>
+    ''' A 10 m x 6 m roof pitched 35° facing south-west, with a module field of 4 x 2 portrait
+    ''' modules from 1 m / 1 m.
+    ''' </summary>
+    Private Shared Function Dach() As Dachzeichnung
+        Dim zeichnung As New Dachzeichnung()
+        zeichnung.ID = 12
+        zeichnung.Name = "Hauptdach"
+        zeichnung.DachNeigung_grad = 35
+        zeichnung.Ausrichtung_grad = 225
+        zeichnung.ListeDachEckpunkte = New List(Of RoofPoint) From {
+            New RoofPoint(1, "", New PointF(0, 0)), New RoofPoint(2, "", New PointF(10000, 0)),
+            New RoofPoint(3, "", New PointF(10000, 6000)), New RoofPoint(4, "", New PointF(0, 6000))}
+        Dim feld As New Modulfield()
+        feld.ID = 1
+        feld.Name = "Feld 1"
+        feld.PVModuleNebeneinander = 4
+        feld.PVModuleUebereinander = 2
+        feld.PositionHorizontal_m = 1
+        feld.PositionVertikal_m = 1
+        feld.IstHochformat = True
+        zeichnung.ListeModulfelder = New List(Of Modulfield) From {feld}
+        Return zeichnung
+    End Function
+
+    ' The roof and its module field, saved and read back through the drawing's own XML, equal the
+    ' original (Dachzeichnung.Equals compares outline, pitch, orientation and the field lists).
+    <Fact>
+    Public Sub Dachzeichnung_MitModulfeld_SpeichernUndLesen()
+        Dim zeichnung As Dachzeichnung = Dach()
+
+        Dim gelesen As Dachzeichnung = Lesen(Speichern(zeichnung))
+
+        Assert.Equal(35, gelesen.DachNeigung_grad)
+        Assert.Equal(225, gelesen.Ausrichtung_grad)
+        Assert.Equal(4, gelesen.ListeDachEckpunkte.Count)
+        Assert.Equal(New PointF(10000, 6000), gelesen.ListeDachEckpunkte(2).DirektePosition_mm)
+        Assert.Equal(1, gelesen.ListeModulfelder.Count)
+        Assert.Equal(4, gelesen.ListeModulfelder(0).PVModuleNebeneinander)
+        Assert.True(Dachzeichnung.Equals(zeichnung, gelesen))
+    End Sub
+
+    ' A copy goes through the same XML, so it equals the original but shares no list with it.
+    <Fact>
+    Public Sub Dachzeichnung_Kopie_GleichAberEigeneListen()
+        Dim zeichnung As Dachzeichnung = Dach()
+
+        Dim kopie As Dachzeichnung = zeichnung.Copy()
+
+        Assert.True(Dachzeichnung.Equals(zeichnung, kopie))
+        Assert.NotSame(zeichnung.ListeModulfelder, kopie.ListeModulfelder)
+    End Sub
+
+End Class
