@@ -67,8 +67,9 @@ Partial Class Dachzeichnung
 
     Public Property Gebaeudehoehe As Integer
 
+    ''' <summary>Modules can be wired only when the drawing holds modules.</summary>
     Public Function IstModulVerschaltungMoeglich() As Boolean
-        Return Nothing
+        Return Me.ListePVModule IsNot Nothing AndAlso Me.ListePVModule.Count > 0
     End Function
 
     Public Property ModulNeigung_Grad As Object
@@ -87,43 +88,68 @@ Partial Class Dachzeichnung
 
     Public Property Farbe As Integer
 
-    Public Property Dachflaeche As SizeF
+    ''' <summary>The roof's outer extent in mm (width, depth).</summary>
+    Public ReadOnly Property Dachflaeche As SizeF
+        Get
+            Return Me.getDachabmessungen_mm()
+        End Get
+    End Property
 
     ''' <summary>Writes one value of the drawing as an element of that name.</summary>
     Public Sub m_writeToXml(ByVal p_writer As System.Xml.XmlWriter, ByVal p_Name As String, ByVal p_Wert As String)
         p_writer.WriteElementString(p_Name, p_Wert)
     End Sub
 
-    Public Property Dachflaeche_m2 As Object
+    ''' <summary>The roof's area in m² (from its outline).</summary>
+    Public ReadOnly Property Dachflaeche_m2 As Decimal
+        Get
+            Return Me.getFlacheDach_qm()
+        End Get
+    End Property
 
     Public Property Standort As Object
 
+    ''' <summary>The roof's outer extent in mm: width and depth of the box around its corners.</summary>
     Public Function getDachabmessungen_mm() As System.Drawing.SizeF
-        Return Nothing
+        Return New SizeF(CSng((getDachRechts_m() - getDachLinks_m()) * 1000), CSng((getDachOben_m() - getDachUnten_m()) * 1000))
     End Function
 
+    ''' <summary>Largest X of the roof corners in m (0 without corners).</summary>
     Public Function getDachRechts_m() As Decimal
-        Return Nothing
+        Dim punkte As List(Of PointF) = getDachPunkteFuerDachabmessungen_mm()
+        If punkte.Count = 0 Then Return 0D
+        Return CDec(punkte.Max(Function(p) p.X)) / 1000D
     End Function
 
+    ''' <summary>Largest Y of the roof corners in m (Y up from the lower left).</summary>
     Public Function getDachOben_m() As Decimal
-        Return Nothing
+        Dim punkte As List(Of PointF) = getDachPunkteFuerDachabmessungen_mm()
+        If punkte.Count = 0 Then Return 0D
+        Return CDec(punkte.Max(Function(p) p.Y)) / 1000D
     End Function
 
+    ''' <summary>Smallest X of the roof corners in m.</summary>
     Public Function getDachLinks_m() As Decimal
-        Return Nothing
+        Dim punkte As List(Of PointF) = getDachPunkteFuerDachabmessungen_mm()
+        If punkte.Count = 0 Then Return 0D
+        Return CDec(punkte.Min(Function(p) p.X)) / 1000D
     End Function
 
+    ''' <summary>Smallest Y of the roof corners in m.</summary>
     Public Function getDachUnten_m() As Decimal
-        Return Nothing
+        Dim punkte As List(Of PointF) = getDachPunkteFuerDachabmessungen_mm()
+        If punkte.Count = 0 Then Return 0D
+        Return CDec(punkte.Min(Function(p) p.Y)) / 1000D
     End Function
 
+    ''' <summary>The roof outline seen from above, in m (the corners' direct positions).</summary>
     Public Function DachPunkteVonOben() As System.Drawing.PointF()
-        Return Nothing
+        Return getDachPunkteFuerDachabmessungen_mm().Select(Function(p) New PointF(p.X / 1000, p.Y / 1000)).ToArray()
     End Function
 
-    Public Function Kopie() As Object
-        Return Nothing
+    ''' <summary>A copy of the drawing (Copy under the name the drawing's undo uses).</summary>
+    Public Function Kopie() As Dachzeichnung
+        Return Me.Copy()
     End Function
 
     Public Property DachkoordinatensystemMassstab As Object
