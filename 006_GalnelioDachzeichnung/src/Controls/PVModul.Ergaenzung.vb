@@ -92,8 +92,6 @@ Partial Class PVModul
         m_PositionInMM = p_PositionInMM
     End Sub
 
-    Public Property ModulID As Integer
-
     Public Function ShiftTasteGedrueckt() As Boolean
         Return Nothing
     End Function
@@ -101,12 +99,6 @@ Partial Class PVModul
     Public Property IsModuleSelect As Boolean
 
     Public Property ParentGeneratorEinheit As Object
-
-    Public Sub ToggleAusrichtung()
-    End Sub
-
-    Public Sub Invalidate()
-    End Sub
 
     Public Property ToolTipText As Object
 
@@ -131,20 +123,10 @@ Partial Class PVModul
 
     Public Property zeichnungsModulgroesse As Object
 
-    Public Property locationInMM As System.Drawing.Point
-
     Public Sub AddPVModul()
     End Sub
 
     Public Property getParent As Object
-
-    Public Sub drawImage()
-    End Sub
-
-    Public Sub initEntsprechendKontextMenü()
-    End Sub
-
-    Public Property IsSelected As Boolean
 
     Public Property ModulGroesse As Object
 
@@ -174,16 +156,12 @@ Partial Class PVModul
 
     Public Property ImSichtbarenBereich As Boolean
 
-    Public Property BackgroundImage As System.Drawing.Image
-
     Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
         Return Nothing
     End Function
 
     Public Sub updateImageStrangverschaltung()
     End Sub
-
-    Public Property Neigung_Grad As Double
 
     Public Function NormiereWinkel(ByVal p1 As Double) As Double
         Return Nothing
@@ -253,38 +231,17 @@ Partial Class PVModul
 
     Public Property Tag As Object
 
-    Public Property IstHochformat As Boolean
-
-    Public Sub SetSelectedOhneBildUpdate(ByVal p1 As Boolean)
-    End Sub
-
-    Public Property Bild As System.Drawing.Image
-
     Public Property PositionImRaster As Object
-
-    Public Property AbstandInMM As System.Drawing.Size
 
     Public Sub AddQuerlattung(ByVal p1 As Object)
     End Sub
 
-    Public Sub Refresh()
-    End Sub
-
-    Public Property Verschaltet As Boolean
-
     Public Sub UpdateModul(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point)
     End Sub
-
-    Public Property Selektiert As Boolean
 
     Public Property Position As Object
 
     Public Property ModulSize As System.Drawing.SizeF
-
-    Public Sub UpdateModulBild()
-    End Sub
-
-    Public Property ModulBild As System.Drawing.Image
 
     Public Property IstSichtbar As Boolean
 
@@ -293,9 +250,6 @@ Partial Class PVModul
     Public Property LabelID As Integer
 
     Public Property GetPositonInCM As System.Drawing.Point
-
-    Public Sub MarkiereFarbe(ByVal p1 As Boolean)
-    End Sub
 
     Public Property setSelected As Boolean
 
@@ -315,33 +269,13 @@ Partial Class PVModul
 
     Public Property coordUnscaled As PointF
 
-    ' MIXED
-    Public Function GetGraphicsPath(Optional ByVal p1 As Object = Nothing, Optional ByVal p2 As Object = Nothing) As System.Drawing.Drawing2D.GraphicsPath
-        Return Nothing
-    End Function
-
-    Public Property Position_mm As System.Drawing.Point
-
-    Public Function GetGraphicPathPVModule(ByVal p1 As System.Drawing.PointF, ByVal p2 As System.Drawing.SizeF) As System.Drawing.Drawing2D.GraphicsPath
-        Return Nothing
-    End Function
-
     Public Property reihenFolge As Object
 
     Public Property PVModulIdentifikation As Object
 
     Public Property Auslegungsrichtung As Global.Galnelio.Typ.Richtung
 
-    ' MIXED
-    Public Function istSelektiert() As Boolean
-        Return Nothing
-    End Function
-
-    Public Property Pos_mm As Object
-
     Public Property Kopie As Integer
-
-    Public Property AnschlussDoseID As Integer
 
     Public Property ModulTyp As Object
 
@@ -364,8 +298,6 @@ Partial Class PVModul
     Public Sub setStrangPosition(ByVal p1 As Integer)
     End Sub
 
-    Public Property Querformat As Boolean
-
     Public Property Abmessung As Object
 
     Public Property GetX As Integer
@@ -375,11 +307,6 @@ Partial Class PVModul
     Public Property GetY2 As Integer
 
     Public Property GetY As Integer
-
-    Public Property GetiId As Integer
-
-    Public Sub SetAnschlussDoseId(ByVal p1 As Object)
-    End Sub
 
     Public Property X As Integer
 
@@ -402,10 +329,6 @@ Partial Class PVModul
 
     Public Property MitStrangverschaltung As Boolean
 
-    Public Property ModulIsSelected As Boolean
-
-    Public Property Originalbild As System.Drawing.Image
-
     Public Property TopmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
 
     Public Property LeftmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
@@ -414,21 +337,6 @@ Partial Class PVModul
 
     Public Sub Focus()
     End Sub
-
-    Public Function getModulIstSelektiert() As Boolean
-        Return Nothing
-    End Function
-
-    Public Function getModulHatFehler() As Boolean
-        Return Nothing
-    End Function
-
-    Public Sub setModulBild(ByVal p1 As System.Drawing.Image)
-    End Sub
-
-    Public Function getModulBildCopy() As System.Drawing.Image
-        Return Nothing
-    End Function
 
     Public Property isActiveModul As Boolean
 
@@ -469,10 +377,6 @@ Partial Class PVModul
 
     Public Property transparent As Boolean
 
-    Public Property intID As Integer
-
-    Public Property istModulFehlerhaft As Boolean
-
     Public Sub SetModulDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Boolean)
     End Sub
 
@@ -503,9 +407,6 @@ Partial Class PVModul
 
     Public Property angle_deg As Object
 
-    Public Sub Auswaehlen(ByVal p1 As Boolean)
-    End Sub
-
     Public Property moved As Boolean
 
     Public Property Rectangle As Object
@@ -515,8 +416,6 @@ Partial Class PVModul
     Public Property RasterPosition As Object
 
     Public Property StrangPosition As Integer
-
-    Public Property WR_Index As Integer
 
     Public Property StrangVerschaltungsIndex As Integer
 
@@ -531,8 +430,6 @@ Partial Class PVModul
         Return Nothing
     End Function
 
-    Public Property modulAbstandInMM As System.Drawing.Size
-
     Public Property sizeInPixel As System.Drawing.SizeF
 
     Public Property isSpecialObject As Boolean
@@ -541,6 +438,311 @@ Partial Class PVModul
 
     Public Property Spalte As Integer
 
+
+    ' Selection under the names the drawing uses; all are the item's Selected.
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property ModulIsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Function istSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+    Public Function getModulIstSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+
+    Public Sub Auswaehlen(ByVal p_Auswahl As Boolean)
+        Me.Selected = p_Auswahl
+    End Sub
+
+
+    Public Sub SetSelectedOhneBildUpdate(ByVal p_Selected As Boolean)
+        Me.SelectWithOutUpdate(p_Selected)
+    End Sub
+
+
+    ' The module's error flag (HasError).
+
+    Public Function getModulHatFehler() As Boolean
+        Return Me.HasError
+    End Function
+
+    Public Property istModulFehlerhaft As Boolean
+        Get
+            Return Me.HasError
+        End Get
+        Set(ByVal value As Boolean)
+            Me.HasError = value
+        End Set
+    End Property
+
+
+    ' The module's connection box (IDAnschlussDose).
+
+    Public Property AnschlussDoseID As Integer
+        Get
+            Return Me.IDAnschlussDose
+        End Get
+        Set(ByVal value As Integer)
+            Me.IDAnschlussDose = value
+        End Set
+    End Property
+
+    Public Sub SetAnschlussDoseId(ByVal p_ID As Integer)
+        Me.IDAnschlussDose = p_ID
+    End Sub
+
+
+    ' The module's ID (the item's ID).
+
+    Public Property ModulID As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
+
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
+
+    Public ReadOnly Property intID As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
+
+
+    ' The module's position in mm (PositionInMM).
+
+    Public Property Position_mm As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+    Public Property Pos_mm As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+    Public Property locationInMM As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+
+    ' Portrait or landscape (Hochkant).
+
+    Public Property IstHochformat As Boolean
+        Get
+            Return Me.Hochkant
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Hochkant = value
+        End Set
+    End Property
+
+    Public Property IstHochkant As Boolean
+        Get
+            Return Me.Hochkant
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Hochkant = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Querformat As Boolean
+        Get
+            Return Not Me.Hochkant
+        End Get
+    End Property
+
+    Public Sub ToggleAusrichtung()
+        Me.Hochkant = Not Me.Hochkant
+    End Sub
+
+
+    ' The gap to the next module in mm (ModulAbstand_mm).
+
+    Public Property AbstandInMM As Size
+        Get
+            Return Me.ModulAbstand_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.ModulAbstand_mm = value
+        End Set
+    End Property
+
+    Public Property modulAbstandInMM As Size
+        Get
+            Return Me.ModulAbstand_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.ModulAbstand_mm = value
+        End Set
+    End Property
+
+
+    Public Property Verschaltet As Boolean
+        Get
+            Return Me.IstVerschaltet
+        End Get
+        Set(ByVal value As Boolean)
+            Me.IstVerschaltet = value
+        End Set
+    End Property
+
+
+    Public Property Neigung_Grad As Double
+        Get
+            Return Me.NeigungGrad
+        End Get
+        Set(ByVal value As Double)
+            Me.NeigungGrad = value
+        End Set
+    End Property
+
+
+    Public Property WR_Index As Integer
+        Get
+            Return Me.WRNummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.WRNummer = value
+        End Set
+    End Property
+
+
+    ' The module's picture (the item's image).
+
+    Public Property ModulBild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property Bild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property Originalbild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property BackgroundImage As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Sub setModulBild(ByVal p_Bild As Image)
+        Me.setImage(p_Bild)
+    End Sub
+
+    Public Function getModulBildCopy() As Image
+        If Me.getImage() Is Nothing Then Return Nothing
+        Return CType(Me.getImage().Clone(), Image)
+    End Function
+
+
+    ' Redraw requests: the module draws its picture anew.
+
+    Public Sub Invalidate()
+        Me.updateImage()
+    End Sub
+
+    Public Sub Refresh()
+        Me.updateImage()
+    End Sub
+
+    Public Sub UpdateModulBild()
+        Me.updateImage()
+    End Sub
+
+    Public Sub drawImage()
+        Me.updateImage()
+    End Sub
+
+
+    Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
+    End Sub
+
+
+    Public Sub MarkiereFarbe(ByVal p_Markiert As Boolean)
+        Me.Markiert = p_Markiert
+    End Sub
+
+
+    ' The module's outline in mm (GetGraphicsPath_mm).
+
+    Public Function GetGraphicsPath(Optional ByVal p_Position_mm As Object = Nothing, Optional ByVal p_Size_mm As Object = Nothing) As Drawing2D.GraphicsPath
+        If TypeOf p_Position_mm Is PointF AndAlso TypeOf p_Size_mm Is SizeF Then Return Me.GetGraphicsPath_mm(DirectCast(p_Position_mm, PointF), DirectCast(p_Size_mm, SizeF))
+        If TypeOf p_Position_mm Is PointF Then Return Me.GetGraphicsPath_mm(DirectCast(p_Position_mm, PointF))
+        Return Me.GetGraphicsPath_mm()
+    End Function
+
+    Public Function GetGraphicPathPVModule(ByVal p_Position_mm As PointF, ByVal p_Size_mm As SizeF) As Drawing2D.GraphicsPath
+        Return Me.GetGraphicsPath_mm(p_Position_mm, p_Size_mm)
+    End Function
 
 End Class
 
