@@ -29,19 +29,7 @@ Partial Class AnschlussDosePVModul
 
     Public Property ModulPosition As System.Drawing.Point
 
-    Public Property PositionPlusPol As System.Drawing.PointF
-
     Public Property Size As Object
-
-    Public Property PositionMinusPol As System.Drawing.PointF
-
-    Public Property KabelPlusPol As String
-
-    Public Property KabelMinusPol As String
-
-    Public Property istPlusBelegt As Boolean
-
-    Public Property istMinusBelegt As Boolean
 
     Public Property KabelelementPlus As Object
 
@@ -77,11 +65,6 @@ Partial Class AnschlussDosePVModul
 
     Public Property KabelIDEnde As Integer
 
-    Public Property AnschlussDoseID As Object
-
-    Public Sub SetzeStatusSelected(ByVal p1 As Boolean)
-    End Sub
-
     Public Property PVModulID As Object
 
     Public Property HatKabel As Boolean
@@ -92,18 +75,6 @@ Partial Class AnschlussDosePVModul
         Return Nothing
     End Function
 
-    Public Function getMinusPolPunkt() As System.Drawing.PointF
-        Return Nothing
-    End Function
-
-    Public Function getPlusPolPunkt() As System.Drawing.PointF
-        Return Nothing
-    End Function
-
-    Public Property KabelIdMinusPol As Object
-
-    Public Property KabelIdPlusPol As Object
-
     Public Function istRechts() As Boolean
         Return Nothing
     End Function
@@ -112,12 +83,8 @@ Partial Class AnschlussDosePVModul
         Return Nothing
     End Function
 
-    Public Property PunktMinusPol As System.Drawing.PointF
-
     Public Sub setKabelID(ByVal p1 As Integer)
     End Sub
-
-    Public Property PunktPlusPol As System.Drawing.PointF
 
     Public Sub setBogenKabelID(ByVal p1 As Integer)
     End Sub
@@ -132,24 +99,11 @@ Partial Class AnschlussDosePVModul
         Return Nothing
     End Function
 
-    Public Sub SetiId(ByVal p1 As Object)
-    End Sub
-
     Public Property DosenTyp As Object
 
     Public Property Polaritaet As Object
 
     Public Property Pfad As System.Drawing.Drawing2D.GraphicsPath
-
-    Public Property Loetpunkt_Minus1 As System.Drawing.PointF
-
-    Public Property Loetpunkt_Plus1 As System.Drawing.PointF
-
-    Public Sub LoetpunktAnschliessen_Minus1(ByVal p1 As Object)
-    End Sub
-
-    Public Sub LoetpunktAnschliessen_Plus1(ByVal p1 As Object)
-    End Sub
 
     Public Property Loetlasche_Plus As Object
 
@@ -159,17 +113,11 @@ Partial Class AnschlussDosePVModul
 
     Public Property hatEingangsKabel As Boolean
 
-    Public Property IsSelected As Boolean
-
     Public Property hatKabel2 As Boolean
 
     Public Property IDKabel2 As Integer
 
     Public Property IDKabel As Integer
-
-    Public Property Index As Integer
-
-    Public Property IDAnschlussDose As Integer
 
     Public Property makierteDose As Boolean
 
@@ -185,8 +133,6 @@ Partial Class AnschlussDosePVModul
 
     Public Property MittelpunktInMM As Object
 
-    Public Property Selektiert As Boolean
-
     Public Property IstBelegt As Boolean
 
     Public Property KabelIDAnfang As Integer
@@ -197,6 +143,174 @@ Partial Class AnschlussDosePVModul
 
     Public Sub SetKabel(ByVal p1 As Object)
     End Sub
+
+    ' The minus pole under the names the drawing uses (PosMinusPol, mm).
+
+    Public Function getMinusPolPunkt() As PointF
+        Return New PointF(Me.PosMinusPol.X, Me.PosMinusPol.Y)
+    End Function
+
+    Public Property PunktMinusPol As PointF
+        Get
+            Return Me.getMinusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosMinusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+    Public Property PositionMinusPol As PointF
+        Get
+            Return Me.getMinusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosMinusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+    Public Property Loetpunkt_Minus1 As PointF
+        Get
+            Return Me.getMinusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosMinusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+
+    ' The plus pole under the names the drawing uses (PosPlusPol, mm).
+
+    Public Function getPlusPolPunkt() As PointF
+        Return New PointF(Me.PosPlusPol.X, Me.PosPlusPol.Y)
+    End Function
+
+    Public Property PunktPlusPol As PointF
+        Get
+            Return Me.getPlusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosPlusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+    Public Property PositionPlusPol As PointF
+        Get
+            Return Me.getPlusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosPlusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+    Public Property Loetpunkt_Plus1 As PointF
+        Get
+            Return Me.getPlusPolPunkt()
+        End Get
+        Set(ByVal value As PointF)
+            Me.PosPlusPol = New Point(CInt(value.X), CInt(value.Y))
+        End Set
+    End Property
+
+
+    ' The cable at the minus pole (MinusPolIDKabel).
+
+    Public Property KabelIdMinusPol As Integer
+        Get
+            Return Me.MinusPolIDKabel
+        End Get
+        Set(ByVal value As Integer)
+            Me.MinusPolIDKabel = value
+        End Set
+    End Property
+
+    Public Sub LoetpunktAnschliessen_Minus1(ByVal p_KabelID As Integer)
+        Me.MinusPolIDKabel = p_KabelID
+    End Sub
+
+
+    ' The cable at the plus pole (PlusPolIDKabel).
+
+    Public Property KabelIdPlusPol As Integer
+        Get
+            Return Me.PlusPolIDKabel
+        End Get
+        Set(ByVal value As Integer)
+            Me.PlusPolIDKabel = value
+        End Set
+    End Property
+
+    Public Sub LoetpunktAnschliessen_Plus1(ByVal p_KabelID As Integer)
+        Me.PlusPolIDKabel = p_KabelID
+    End Sub
+
+
+    Public ReadOnly Property istPlusBelegt As Boolean
+        Get
+            Return Me.PlusPolBelegt
+        End Get
+    End Property
+
+    Public ReadOnly Property istMinusBelegt As Boolean
+        Get
+            Return Me.MinusPolBelegt
+        End Get
+    End Property
+
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Sub SetzeStatusSelected(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
+    End Sub
+
+
+    ' The box's ID (the item's ID).
+
+    Public Property AnschlussDoseID As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
+
+    Public Property IDAnschlussDose As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
+
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
+    End Sub
+
+    ''' <summary>Names of the cables at the poles, as the wiring shows them.</summary>
+    Public Property KabelPlusPol As String
+
+    Public Property KabelMinusPol As String
+
+    ''' <summary>Position of the box in the order of the drawing's modules.</summary>
+    Public Property Index As Integer
 
 End Class
 
