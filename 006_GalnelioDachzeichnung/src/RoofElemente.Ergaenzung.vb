@@ -1705,7 +1705,7 @@ Partial Public Class RoofElemente
 
     ''' <summary>
     ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
-    ''' oben, relativ zum tiefsten Punkt), dann Dachkonstruktion, Modulfelder, Module, Schienen,
+    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module, Schienen,
     ''' Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
     ''' toDatenDachzeichnung sie schreibt.
     ''' </summary>
@@ -1713,12 +1713,20 @@ Partial Public Class RoofElemente
         If p_DatenDachzeichnung Is Nothing Then Exit Sub
 
         If p_DatenDachzeichnung.ListeDachEckpunkte IsNot Nothing AndAlso p_DatenDachzeichnung.ListeDachEckpunkte.Count > 0 Then
+            ' Gespeichert ist nach oben ab dem tiefsten Punkt (mm); gezeichnet wird nach unten ab
+            ' dem hoechsten Punkt (cm). Der Ursprung liegt links unten auf der Hoehe des tiefsten
+            ' Punktes: bei Punkten mit Y 0 und 6000 mm liegt er bei 600 cm, der Punkt mit Y 6000
+            ' bei 0 cm.
+            Dim hoechstesY_mm As Single = Single.MinValue
+            For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
+                hoechstesY_mm = System.Math.Max(hoechstesY_mm, eckpunkt.DirektePosition_mm.Y)
+            Next
             Dim punkte_cm As New List(Of PointF)
             For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
-                ' 2500 mm nach rechts und 1200 mm nach oben werden (250 cm, -120 cm).
-                punkte_cm.Add(New PointF(eckpunkt.DirektePosition_mm.X / 10.0F, -eckpunkt.DirektePosition_mm.Y / 10.0F))
+                punkte_cm.Add(New PointF(eckpunkt.DirektePosition_mm.X / 10.0F, (hoechstesY_mm - eckpunkt.DirektePosition_mm.Y) / 10.0F))
             Next
-            Me.Dacheckpunkte_cm = punkte_cm.ToArray()
+            Me.InitRoof(punkte_cm.ToArray(), True, True)
+            Me.Origin_cm = New PointF(0, hoechstesY_mm / 10.0F)
         End If
 
         Me.LeseDachkonstruktionEin(p_DatenDachzeichnung)

@@ -39,13 +39,17 @@ Public Class UserRoofCompleteTest
 
             Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
 
-            System.IO.File.WriteAllText("/tmp/h6a_dbg.txt", String.Format("rpc={0} eck={1} pts={2} pv={3}", dach.RoofElemente1.RoofpointsControls.Count, gespeichert.ListeDachEckpunkte.Count, If(dach.RoofElemente1.Dacheckpunkte_cm Is Nothing, -1, dach.RoofElemente1.Dacheckpunkte_cm.Length), gespeichert.ListePVModule.Count))
+            ' The drawing writes its corners back where the data model put them: the lowest
+            ' corner at Y 0, X from the leftmost corner.
+            Assert.Equal(4, gespeichert.ListeDachEckpunkte.Count)
+            For i As Integer = 0 To 3
+                Assert.Equal(daten.ListeDachEckpunkte(i).DirektePosition_mm, gespeichert.ListeDachEckpunkte(i).DirektePosition_mm)
+            Next
             Assert.Equal(6, gespeichert.ListePVModule.Count)
 
             Dim serializer As New XmlSerializer(GetType(Dachzeichnung))
             Dim text As New StringWriter()
             serializer.Serialize(text, gespeichert)
-            System.IO.File.WriteAllText("/tmp/h6a_dach.xml", text.ToString())
             Dim gelesen As Dachzeichnung = DirectCast(serializer.Deserialize(New StringReader(text.ToString())), Dachzeichnung)
 
             Assert.Equal(4, gelesen.ListeDachEckpunkte.Count)
