@@ -78,8 +78,6 @@ Partial Public Class RoofElemente
 
     Public Property BefestigungsBreite As Single
 
-    Public Sub BeginUpdate()
-    End Sub
 
 
     Public Function BerechneRoofTop() As Object
@@ -148,8 +146,6 @@ Partial Public Class RoofElemente
     Public Sub CleanupRoofModuleAfterStatikBerechnung()
     End Sub
 
-    Public Sub ClearModulSelection()
-    End Sub
 
 
     Public Sub ClearRoof()
@@ -228,8 +224,6 @@ Partial Public Class RoofElemente
 
     Public Property EmpiricalWidth As Single
 
-    Public Sub EndUpdate()
-    End Sub
 
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
@@ -432,8 +426,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub LoescheSelektierteStoerobjekte()
-    End Sub
 
     Public Sub MakierteModuleSortieren()
     End Sub
@@ -491,8 +483,6 @@ Partial Public Class RoofElemente
 
     Public Property ModulVerbindungModus As Boolean
 
-    Public Sub ModulZeichnen(ByVal p1 As Object)
-    End Sub
 
     Public Property Modulansicht As Object
 
@@ -527,8 +517,6 @@ Partial Public Class RoofElemente
     Public Property MouseDownLocation As PointF
 
 
-    Public Sub MoveSelectedPVDisturbObjects(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
     Public Property MultFaktor As Single
 
@@ -994,8 +982,6 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub clearMarkingRect(ByVal p1 As Object)
-    End Sub
 
 
     Public Property cmTOpx As Object
@@ -1326,11 +1312,7 @@ Partial Public Class RoofElemente
     Public Sub naechstenKabelpunktSelektieren()
     End Sub
 
-    Public Sub naechstesElementSelektieren()
-    End Sub
 
-    Public Sub naechstesModulSelektieren()
-    End Sub
 
     Public Function objGraphikZeichnung(ByVal p1 As Object) As Object
         Return Nothing
@@ -1385,8 +1367,6 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub resetAuswahl()
-    End Sub
 
     Public Sub reverseReorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1402,15 +1382,9 @@ Partial Public Class RoofElemente
     Public Sub scapeBorder(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
     End Sub
 
-    Public Sub selectModuls(ByVal p1 As Object, Optional ByVal p2 As Object = Nothing)
-    End Sub
-
-    Public Sub selectedRoofIndexshiftStart(ByVal p1 As Object, ByVal p2 As Object)
-    End Sub
 
 
-    Public Sub selectionModuleAborted()
-    End Sub
+
 
     Public Sub setDruckDisturZone(ByVal p1 As Object)
     End Sub
@@ -1433,8 +1407,6 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub setzeMarkierung(ByVal p1 As Object)
-    End Sub
 
 
     Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
@@ -1456,8 +1428,6 @@ Partial Public Class RoofElemente
 
     Public Property ttDachdaten As Object
 
-    Public Sub unMarkAllPoints()
-    End Sub
 
     Public Sub updateDatagrid()
     End Sub
@@ -2722,5 +2692,102 @@ Partial Public Class RoofElemente
             Return Me.PictureBoxDach
         End Get
     End Property
+
+
+    Public Sub BeginUpdate()
+        Me.SuspendLayout()
+    End Sub
+
+    Public Sub EndUpdate()
+        Me.ResumeLayout()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ClearModulSelection()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub selectionModuleAborted()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub resetAuswahl()
+        Me.auswahlAufheben()
+    End Sub
+
+    Public Sub unMarkAllPoints()
+        Me.RoofPointUnselectAll()
+    End Sub
+
+    Public Sub setzeMarkierung(ByVal p_Startpunkt As Point)
+        m_MarkStartpoint = p_Startpunkt
+    End Sub
+
+    Public Sub clearMarkingRect(ByVal p_Grafik As Graphics)
+        m_MarkRectAngleF = RectangleF.Empty
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Entfernt die ausgewaehlten Dachobjekte.</summary>
+    Public Sub LoescheSelektierteStoerobjekte()
+        Me.ListeStoerObjekte.RemoveAll(Function(objekt As Controls.Dachobjekt) objekt.Selected)
+        Me.UpdateRegion()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Verschiebt die ausgewaehlten Dachobjekte um den Versatz (Pixel).</summary>
+    Public Sub MoveSelectedPVDisturbObjects(ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            If objekt.Selected Then objekt.Location = New Point(CInt(objekt.Location.X + p_VersatzX), CInt(objekt.Location.Y + p_VersatzY))
+        Next
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Verschiebt den ausgewaehlten Dachpunkt um den Versatz (cm).</summary>
+    Public Sub selectedRoofIndexshiftStart(ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        If m_Points Is Nothing OrElse m_SelectedRoofpointID < 0 OrElse m_SelectedRoofpointID >= m_Points.Length Then Exit Sub
+        Dim punkt As PointF = m_Points(m_SelectedRoofpointID)
+        Me.MoveRoofpointTo(New PointF(punkt.X + p_VersatzX, punkt.Y + p_VersatzY), m_SelectedRoofpointID)
+    End Sub
+
+    ''' <summary>Waehlt die Module aus, die das Rechteck (Pixel) beruehrt; ohne Rechteck wird die Auswahl aufgehoben.</summary>
+    Public Sub selectModuls(Optional ByVal p1 As Object = Nothing, Optional ByVal p2 As Object = Nothing, Optional ByVal p3 As Object = Nothing)
+        If TypeOf p1 Is RectangleF AndAlso Not DirectCast(p1, RectangleF).IsEmpty Then
+            Dim bereich As RectangleF = DirectCast(p1, RectangleF)
+            For Each modul As Controls.PVModul In m_ListePVModule
+                modul.Selektiert = bereich.IntersectsWith(New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height))
+            Next
+        Else
+            Me.DeselectAllSelectedModule()
+        End If
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ModulZeichnen(ByVal p_Modul As Controls.PVModul)
+        p_Modul.updateImage()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt das Modul nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>
+    Public Sub naechstesModulSelektieren()
+        If m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0 Then Exit Sub
+        Dim index As Integer = m_ListePVModule.FindIndex(Function(modul As Controls.PVModul) modul.Selektiert)
+        For Each modul As Controls.PVModul In m_ListePVModule
+            modul.Selektiert = False
+        Next
+        m_ListePVModule((index + 1) Mod m_ListePVModule.Count).Selektiert = True
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt das Dachobjekt nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>
+    Public Sub naechstesElementSelektieren()
+        If Me.ListeStoerObjekte.Count = 0 Then Exit Sub
+        Dim index As Integer = Me.ListeStoerObjekte.FindIndex(Function(objekt As Controls.Dachobjekt) objekt.Selected)
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            objekt.Selected = False
+        Next
+        Me.ListeStoerObjekte((index + 1) Mod Me.ListeStoerObjekte.Count).Selected = True
+        Me.Invalidate()
+    End Sub
 
 End Class
