@@ -16,7 +16,8 @@ Partial Class Buegel
             If TypeOf p_Art Is BuegelVariante Then m_ArtDesBuegels = DirectCast(p_Art, BuegelVariante)
         End Sub
 
-    Public Sub SetiId(ByVal p1 As Integer)
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
     End Sub
 
     Public Property Image As System.Drawing.Image

@@ -50,6 +50,7 @@ Partial Class Dachkonstruktion
     Public Shared Property PFETTENDACH As Global.Galnelio.Typ.Dachkonstruktion
 
     Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
     End Sub
 
     Public Property GetSizeFinDrawing As System.Drawing.SizeF

@@ -183,7 +183,7 @@ Partial Class Dachobjekt
     End Function
 
     Public Function istSelektiert() As Boolean
-        Return Nothing
+        Return Me.Selected
     End Function
 
     ' MIXED

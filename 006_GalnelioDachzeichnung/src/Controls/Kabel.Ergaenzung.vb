@@ -17,6 +17,7 @@ Partial Class Kabel
     End Sub
 
     Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
     End Sub
 
     Public Property IsSelected As Boolean
@@ -27,7 +28,8 @@ Partial Class Kabel
 
     Public Property KabelID As Object
 
-    Public Sub SetzeStatusSelected(ByVal p1 As Boolean)
+    Public Sub SetzeStatusSelected(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
     End Sub
 
     Public Function getcableFrom() As Object
@@ -55,7 +57,8 @@ Partial Class Kabel
 
     Public Property IDAnschlussDose As Object
 
-    Public Sub selectKabel(ByVal p1 As Boolean)
+    Public Sub selectKabel(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
     End Sub
 
     Public Property Selektiert As Boolean

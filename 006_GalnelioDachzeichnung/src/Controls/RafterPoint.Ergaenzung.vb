@@ -19,16 +19,19 @@ Partial Class RafterPoint
         End Sub
 
     Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
     End Sub
 
     Public Property IstAusgewaehlt As Boolean
 
     Public Property typ As Object
 
-    Public Sub SetiId(ByVal p1 As Integer)
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
     End Sub
 
-    Public Sub SetIsSelected(ByVal p1 As Boolean)
+    Public Sub SetIsSelected(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
     End Sub
 
     Public Property ClipID As Object

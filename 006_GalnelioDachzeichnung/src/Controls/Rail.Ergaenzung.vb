@@ -20,6 +20,7 @@ Partial Class Rail
         End Sub
 
     Public Sub initEntsprechendKontextMenu()
+        Me.buildContextMenu()
     End Sub
 
     Public Sub BringToFront()
@@ -33,10 +34,12 @@ Partial Class Rail
 
     Public Property typ As Object
 
-    Public Sub SetiId(ByVal p1 As Integer)
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
     End Sub
 
-    Public Sub SetIsSelected(ByVal p1 As Boolean)
+    Public Sub SetIsSelected(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
     End Sub
 
 

@@ -17,7 +17,8 @@ Partial Class Verblechung
             Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
         End Sub
 
-    Public Sub SetiId(ByVal p1 As Integer)
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
     End Sub
 
     Public Property Image As System.Drawing.Image

@@ -26,7 +26,11 @@ Partial Class AnschlussDosePVModul
 
     Public Property Location_m As Object
 
-    Public Property GetiId As Object
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
 
     Public Property DosenTyp As Object
 

@@ -9,7 +9,11 @@ Partial Class Buegel
         MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
     End Sub
 
-    Public Property GetiId As Integer
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
 
     Public Property Richtung As Object
 

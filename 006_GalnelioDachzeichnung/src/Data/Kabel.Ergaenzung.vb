@@ -20,7 +20,11 @@ Partial Class Kabel
 
     Public Property IstKabelPlazieren As Object
 
-    Public Property GetiId As Integer
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
 
     Public Property KabelTyp As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
 

@@ -15,9 +15,17 @@ Partial Class RafterPoint
 
     Public Property typ As Object
 
-    Public Property GetIsSelected As Boolean
+    Public ReadOnly Property GetIsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
 
-    Public Property GetiId As Integer
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
 
     Public Property IdHorizontal As Integer
 

@@ -17,9 +17,17 @@ Partial Class Rail
 
     Public Property typ As Object
 
-    Public Property GetiId As Integer
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
 
-    Public Property GetIsSelected As Boolean
+    Public ReadOnly Property GetIsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
 
     Public Property Size As Object
 
