@@ -72,10 +72,6 @@ Partial Class Dachobjekt
 
     Public Property PosY_cm As Object
 
-    Public Function GetDataDachobjekt(ByVal p1 As Boolean) As Global.Galnelio.Dachzeichnung.Data.Dachobjekt
-        Return Nothing
-    End Function
-
     Public Property Farbe As Object
 
     Public Property Hoehe As Object
@@ -84,19 +80,11 @@ Partial Class Dachobjekt
 
     Public Property Schattenwurf As Object
 
-    Public Property Bezeichnung As String
-
-    Public Property ObjektTyp As Object
-
     Public Property RegionPx As Object
 
     Public Function GetRegion(ByVal p1 As Integer, ByVal p2 As Integer) As Object
         Return Nothing
     End Function
-
-    Public Property GetRealPosition As System.Drawing.Point()
-
-    Public Property IsSelected As Boolean
 
     Public Property Size As Object
 
@@ -115,8 +103,6 @@ Partial Class Dachobjekt
     Public Property AblationActive As Boolean
 
     Public Property Bounds As Object
-
-    Public Property DisturbObjektType As Global.Galnelio.Dachzeichnung.enumDisturbObjektType
 
     ''' <summary>The obstacle's data (getData under the name the drawing uses).</summary>
     Public Function getDisturObjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
@@ -137,59 +123,20 @@ Partial Class Dachobjekt
 
     Public Property LocationRelativeToFormOriginInUnit As PointF
 
-    Public Sub moveRelative(ByVal p1 As Single, ByVal p2 As Single)
-    End Sub
-
     Public Property hatVerschattung As Boolean
 
     Public Property Verschattung As Object
 
-    Public Sub refreshDisplay()
-    End Sub
-
-    Public Property setSelected As Boolean
-
     Public Sub BringToFront()
     End Sub
 
-    Public Property toDatenDachobjekt As Global.Galnelio.Dachzeichnung.Data.Dachobjekt
-
-    Public Property Selektiert As Boolean
-
     Public Property Abmessung As Object
-
-    ' MIXED
-    Public Function GetDispTurbObjektVertices(Optional ByVal p1 As Object = Nothing) As Object
-        Return Nothing
-    End Function
-
-    ' MIXED
-    Public Function GetPixelVertices(Optional ByVal p1 As Object = Nothing) As Object
-        Return Nothing
-    End Function
-
-    Public Function GetItem(ByVal p1 As Boolean) As Object
-        Return Nothing
-    End Function
 
     Public Property RealPosition As System.Drawing.PointF
 
     Public Property OriginX_cm As Single
 
     Public Property OriginY_cm As Single
-
-    Public Function ContainsPoint(ByVal p1 As Object) As Boolean
-        Return Nothing
-    End Function
-
-    Public Function istSelektiert() As Boolean
-        Return Me.Selected
-    End Function
-
-    ' MIXED
-    Public Function Eckpunkte(Optional ByVal p1 As Object = Nothing) As Object
-        Return Nothing
-    End Function
 
     Public Property GroesseF As System.Drawing.SizeF
 
@@ -199,6 +146,136 @@ Partial Class Dachobjekt
 
     Public Property getBoundingRechteckYInRoof As Single
 
+
+    ' The obstacle's data under the names the drawing uses (getData).
+
+    Public Function GetDataDachobjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
+    End Function
+
+    Public Function GetItem(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
+    End Function
+
+    Public ReadOnly Property toDatenDachobjekt As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Get
+            Return Me.getData()
+        End Get
+    End Property
+
+
+    ' Selection under the names the drawing uses (Selected).
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property setSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Function istSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+
+    Public Property Bezeichnung As String
+        Get
+            Return Me.Name
+        End Get
+        Set(ByVal value As String)
+            Me.Name = value
+        End Set
+    End Property
+
+
+    ' The kind of obstacle (Typ).
+
+    Public Property DisturbObjektType As enumDisturbObjektType
+        Get
+            Return Me.Typ
+        End Get
+        Set(ByVal value As enumDisturbObjektType)
+            Me.Typ = value
+        End Set
+    End Property
+
+    Public Property ObjektTyp As enumDisturbObjektType
+        Get
+            Return Me.Typ
+        End Get
+        Set(ByVal value As enumDisturbObjektType)
+            Me.Typ = value
+        End Set
+    End Property
+
+
+    ' The obstacle's corners on the drawing and in cm.
+
+    Public ReadOnly Property GetRealPosition As Point()
+        Get
+            Return Me.ObjectPoints
+        End Get
+    End Property
+
+    ''' <summary>The corners on the drawing (the array itself, so callers may move them in place).</summary>
+    Public ReadOnly Property GetPixelVertices As Point()
+        Get
+            Return m_Points
+        End Get
+    End Property
+
+    ''' <summary>The corners in cm (the array itself, so callers may move them in place).</summary>
+    Public ReadOnly Property GetDispTurbObjektVertices As PointF()
+        Get
+            Return m_PointsInCM
+        End Get
+    End Property
+
+    ''' <summary>The corners in cm (as GetDispTurbObjektVertices).</summary>
+    Public ReadOnly Property Eckpunkte As PointF()
+        Get
+            Return m_PointsInCM
+        End Get
+    End Property
+
+
+    ''' <summary>Whether the point (drawing coordinates) lies inside the obstacle.</summary>
+    Public Function ContainsPoint(ByVal p_Punkt As Point) As Boolean
+        Return Me.ObjectRegion IsNot Nothing AndAlso Me.ObjectRegion.IsVisible(p_Punkt)
+    End Function
+
+
+    ''' <summary>Moves the obstacle by the given distance in cm.</summary>
+    Public Sub moveRelative(ByVal p_dx_cm As Single, ByVal p_dy_cm As Single)
+        Me.StartX_cm += p_dx_cm
+        Me.StartY_cm += p_dy_cm
+        Me.Location = New Point(Me.Location.X + CInt(p_dx_cm), Me.Location.Y + CInt(p_dy_cm))
+    End Sub
+
+
+    Public Sub refreshDisplay()
+        Me.updateImage()
+    End Sub
 
 End Class
 
