@@ -78,4 +78,17 @@ Public Class DachzeichnungXmlTest
         Assert.NotSame(zeichnung.ListeModulfelder, kopie.ListeModulfelder)
     End Sub
 
+    ' The 10 m x 6 m roof measured from its corners: extent 10000 x 6000 mm, area 10 * 6 = 60 m²;
+    ' the default margins of 0.15 m take 10 * 0.15 * 2 + 6 * 0.15 * 2 = 4.8 m² (corners counted
+    ' twice); without obstacles 60 - 4.8 = 55.2 m² can be covered.
+    <Fact>
+    Public Sub Dachzeichnung_FlaechenAusEckpunkten()
+        Dim zeichnung As Dachzeichnung = Dach()
+
+        Assert.Equal(New SizeF(10000, 6000), zeichnung.getDachabmessungen_mm())
+        Assert.Equal(60D, zeichnung.getFlacheDach_qm(), 3)
+        Assert.Equal(4.8D, zeichnung.getFlacheRandAbstaende_qm(), 3)
+        Assert.Equal(55.2D, zeichnung.getFlacheBesetzbar_qm(), 3)
+    End Sub
+
 End Class

@@ -142,9 +142,15 @@ Partial Class Dachzeichnung
         Return CDec(punkte.Min(Function(p) p.Y)) / 1000D
     End Function
 
-    ''' <summary>The roof outline seen from above, in m (the corners' direct positions).</summary>
+    ''' <summary>
+    ''' The roof outline in m measured from its top edge (Y downwards), closed by repeating the
+    ''' first corner, as the area formula (getFlache_mQuadrat) takes it.
+    ''' </summary>
     Public Function DachPunkteVonOben() As System.Drawing.PointF()
-        Return getDachPunkteFuerDachabmessungen_mm().Select(Function(p) New PointF(p.X / 1000, p.Y / 1000)).ToArray()
+        Dim oben_m As Single = CSng(getDachOben_m())
+        Dim punkte As List(Of PointF) = getDachPunkteFuerDachabmessungen_mm().Select(Function(p) New PointF(p.X / 1000, oben_m - p.Y / 1000)).ToList()
+        If punkte.Count > 0 Then punkte.Add(punkte(0))
+        Return punkte.ToArray()
     End Function
 
     ''' <summary>A copy of the drawing (Copy under the name the drawing's undo uses).</summary>
