@@ -1,20 +1,23 @@
+Imports System.Drawing
+
 Namespace Galnelio.Interface.Gestellsystem
 
     ''' <summary>
-    ''' What a rack system needs to lay modules on the roof: the area, rows and columns,
-    ''' portrait or landscape, and where to start.
+    ''' Was die Dachzeichnung einem Gestellsystem übergibt, damit es Module setzt
+    ''' (IGestellsystem.platziereModule).
     ''' </summary>
     Public Class addModuleParameter
         Public Property AnzModul As Integer
         Public Property DachVoll As Boolean
         Public Property ModulMontageHochkant As Boolean
-        ''' <summary>The roof drawing's start corner (its enum Typ.StartPosition).</summary>
-        Public Property StartPosition As Integer
-        Public Property LinkeUntereGeneratoreckeVonObenLinksX_cm As Single
-        Public Property LinkeUntereGeneratoreckeVonObenLinksY_cm As Single
-        Public Property Bereich As System.Drawing.RectangleF
+        ''' <summary>Ecke, von der aus belegt wird (Typ.StartPosition der Dachzeichnung); Nothing, wenn keine.</summary>
+        Public Property StartPosition As Object
+        Public Property StartKoordinate_mm As Point
+        Public Property Bereich As RectangleF
         Public Property Reihen As Integer
         Public Property Spalten As Integer
+        Public Property LinkeUntereGeneratoreckeVonObenLinksX_cm As Double
+        Public Property LinkeUntereGeneratoreckeVonObenLinksY_cm As Double
     End Class
 
 End Namespace
