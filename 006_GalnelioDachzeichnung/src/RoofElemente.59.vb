@@ -58,7 +58,7 @@ Partial Public Class RoofElemente
                 ' If no side view is possible, nothing is shown and the flag stays unchanged,
                 ' so a later switch does not reset the view.
                 If getSeitenAnsichtMoeglich() Then
-                    parentRoof.SeitenansichtEinblenden()
+                    parentRoof.SeitenAnsichtAnzeigen()
                     m_SeitenansichtWarAktiv = True
                 End If
             Case enumDachModus.Strangverschaltung

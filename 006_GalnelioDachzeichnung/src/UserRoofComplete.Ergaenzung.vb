@@ -3,11 +3,7 @@ Imports Galnelio.Dachzeichnung.Data
 
 Partial Public Class UserRoofComplete
 
-    Public Sub AktualisiereAnsicht()
-    End Sub
 
-    Public Sub AktualisiereDach(ByVal p1 As Object)
-    End Sub
 
     Public Property AnzahlModuleGesamt As Integer
 
@@ -117,8 +113,6 @@ Partial Public Class UserRoofComplete
     Public Sub InitUserRoofEditor(ByVal p1 As Object)
     End Sub
 
-    Public Sub InnerFocus(ByVal p1 As Object)
-    End Sub
 
     Public Property IsInitialized As Boolean
 
@@ -160,11 +154,7 @@ Partial Public Class UserRoofComplete
 
     Public Property RandLEDModul As RandLEDFeld
 
-    Public Sub Repaint(ByVal p1 As Object)
-    End Sub
 
-    Public Sub ResetAnsichtAuf0()
-    End Sub
 
     Public Property RoofAngle As Object
 
@@ -174,8 +164,6 @@ Partial Public Class UserRoofComplete
 
     Public Property SchattenIndex As Integer
 
-    Public Sub SeitenansichtEinblenden()
-    End Sub
 
 
     Public Property ShowDachkonstruktion As Boolean
@@ -201,15 +189,11 @@ Partial Public Class UserRoofComplete
 
     Public Property StiftDicke As Object
 
-    Public Sub StrangVerschaltungAktualisieren()
-    End Sub
 
     Public Property SumWaste_mm As Single
 
     Public Property SumWidth_mm As Single
 
-    Public Sub UpdateStatus()
-    End Sub
 
 
     Public Property Verschattung As Object
@@ -226,8 +210,6 @@ Partial Public Class UserRoofComplete
 
     Public Property ZeigeGespiegeltesDach As Boolean
 
-    Public Sub aktualisierePVModul(ByVal p1 As Object)
-    End Sub
 
     Public Property anzahlMPPTverschattungFrei_ist As Integer
 
@@ -324,8 +306,6 @@ Partial Public Class UserRoofComplete
 
     Public Property relationToInner As Object
 
-    Public Sub resetDachelemente()
-    End Sub
 
     Public Property roofCovering As Object
 
@@ -338,8 +318,6 @@ Partial Public Class UserRoofComplete
     Public Sub setModulElementOpTransparent()
     End Sub
 
-    Public Sub setzeDachInfo(ByVal p1 As Object)
-    End Sub
 
     Public Sub tasteSenden(ByVal p1 As Object)
     End Sub
@@ -445,6 +423,58 @@ Partial Public Class UserRoofComplete
     ''' <summary>Schaltet das Ziegelraster ein oder aus.</summary>
     Public Sub UseRaster(ByVal p_Verwenden As Boolean)
         Me.ShowZiegelRaster(p_Verwenden)
+    End Sub
+
+
+    ''' <summary>Zeigt das Bild mit Lineal und Koordinaten als Hintergrund des Steuerelements.</summary>
+    Public Sub Repaint(ByVal p_Bild As Bitmap)
+        Me.BackgroundImage = p_Bild
+    End Sub
+
+    Public Sub AktualisiereAnsicht()
+        Me.RoofElemente1.Invalidate()
+        Me.DrawCoordinate(False)
+    End Sub
+
+    ''' <summary>Uebernimmt die Daten der Dachzeichnung in das Steuerelement.</summary>
+    Public Sub AktualisiereDach(ByVal p_Daten As Data.Dachzeichnung)
+        Me.importDatenAusDatenDachzeichnung(p_Daten)
+    End Sub
+
+    ''' <summary>Die eingelesene Dachzeichnung wird die Dachzeichnung des Steuerelements.</summary>
+    Public Sub setzeDachInfo(ByVal p_Daten As Data.Dachzeichnung)
+        Me.DatenZeichnung = p_Daten
+    End Sub
+
+    ''' <summary>Leert die Elemente des Daches vor dem Einlesen.</summary>
+    Public Sub resetDachelemente()
+        Me.RoofElemente1.clearLists()
+        Me.RoofElemente1.clearDachobject()
+        Me.RoofElemente1.clearVerschattung()
+    End Sub
+
+    Public Sub UpdateStatus()
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    Public Sub StrangVerschaltungAktualisieren()
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    ''' <summary>Setzt den Fokus auf das innere Steuerelement mit dem Namen.</summary>
+    Public Sub InnerFocus(ByVal p_Name As String)
+        Dim gefunden As Control() = Me.Controls.Find(p_Name, True)
+        If gefunden.Length > 0 Then gefunden(0).Focus()
+    End Sub
+
+    ''' <summary>Massstab 1:1 und Ansicht an den Anfang gerollt.</summary>
+    Public Sub ResetAnsichtAuf0()
+        Me.RoofElemente1.RoofZoomBack()
+        Me.RoofFrame.AutoScrollPosition = Point.Empty
+    End Sub
+
+    Public Sub aktualisierePVModul(ByVal p_PVModul As Galnelio.Interface.Zeichnung.IPVModul)
+        Me.RoofElemente1.Refresh()
     End Sub
 
 End Class
