@@ -202,11 +202,7 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub DrawSelectedRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
-    Public Sub DrawSpur(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     Public Property DrawingOffset As PointF
 
@@ -716,8 +712,6 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Sub SetRoofValid(ByVal p1 As Object)
-    End Sub
 
 
 
@@ -728,8 +722,6 @@ Partial Public Class RoofElemente
     Public Sub SetStatikAnzeige(ByVal p1 As Object)
     End Sub
 
-    Public Sub SetzeDachGeaendert(ByVal p1 As Object)
-    End Sub
 
     Public Sub SetzeKabelmodus(ByVal p1 As Object)
     End Sub
@@ -1277,8 +1269,6 @@ Partial Public Class RoofElemente
     Public Sub kabelNachUntenErzeugen(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub keyControlGraphicsBoolean(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
-    End Sub
 
     ''' <summary>True, wenn Kabel Punkt fuer Punkt per Klick gezeichnet werden.</summary>
     Public Function klickModusKabelzeichnung() As Boolean
@@ -2788,6 +2778,38 @@ Partial Public Class RoofElemente
         Next
         Me.ListeStoerObjekte((index + 1) Mod Me.ListeStoerObjekte.Count).Selected = True
         Me.Invalidate()
+    End Sub
+
+
+    Public Sub SetzeDachGeaendert(ByVal p_Geaendert As Boolean)
+        Me.Geaendert = p_Geaendert
+    End Sub
+
+    Public Sub SetRoofValid(ByVal p_Gueltig As Boolean)
+        roofValid = p_Gueltig
+    End Sub
+
+    ''' <summary>Fuellt die um den Versatz verschobene Region halbdurchsichtig in der Markierungsfarbe.</summary>
+    Public Sub DrawSelectedRegion(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        Me.FuelleVerschobeneRegion(p_Region, p_VersatzX, p_VersatzY, Color.FromArgb(96, m_penMarkierung.Color))
+    End Sub
+
+    ''' <summary>Zeichnet die Spur eines verschobenen Moduls: die um den Versatz verschobene Region halbdurchsichtig grau.</summary>
+    Public Sub DrawSpur(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        Me.FuelleVerschobeneRegion(p_Region, p_VersatzX, p_VersatzY, Color.FromArgb(96, Color.Gray))
+    End Sub
+
+    Private Sub FuelleVerschobeneRegion(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single, ByVal p_Farbe As Color)
+        Dim verschoben As Region = p_Region.Clone()
+        verschoben.Translate(p_VersatzX, p_VersatzY)
+        Using grafik As Graphics = Me.CreateGraphics(), pinsel As New SolidBrush(p_Farbe)
+            grafik.FillRegion(pinsel, verschoben)
+        End Using
+    End Sub
+
+    ''' <summary>Zeichnet das Bild an der Stelle in die Grafik.</summary>
+    Public Sub keyControlGraphicsBoolean(ByVal p_Grafik As Graphics, ByVal p_Bild As Image, ByVal p_Position As Point)
+        If p_Bild IsNot Nothing Then p_Grafik.DrawImage(p_Bild, p_Position)
     End Sub
 
 End Class
