@@ -151,9 +151,6 @@ Partial Class PVModul
     Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
     End Sub
 
-    Public Sub reSetHighLight()
-    End Sub
-
     Public Property ImSichtbarenBereich As Boolean
 
     Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
@@ -216,17 +213,6 @@ Partial Class PVModul
 
     Public Property MPPTNummer As Integer
 
-    Public Property NummerStrang As Integer
-
-    Public Property NummerString As Integer
-
-    Public Property PositionInStrang As Integer
-
-    Public Property Orientierung As Global.Galnelio.Typ.Richtung
-
-    Public Sub setModulAllenWertenZu(ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As Global.Galnelio.Interface.Strangverschaltung.IWechselrichter, ByVal p4 As Integer, ByVal p5 As Integer, ByVal p6 As Integer, ByVal p7 As Global.Galnelio.Typ.Richtung, ByVal p8 As Boolean)
-    End Sub
-
     Public Property Markiert As Boolean
 
     Public Property Tag As Object
@@ -265,15 +251,11 @@ Partial Class PVModul
 
     Public Property fi_internNumberWR As Integer
 
-    Public Property StrangNummer As Object
-
     Public Property coordUnscaled As PointF
 
     Public Property reihenFolge As Object
 
     Public Property PVModulIdentifikation As Object
-
-    Public Property Auslegungsrichtung As Global.Galnelio.Typ.Richtung
 
     Public Property Kopie As Integer
 
@@ -294,9 +276,6 @@ Partial Class PVModul
     Public Property siteLocation As Object
 
     Public Property ModulNr As Object
-
-    Public Sub setStrangPosition(ByVal p1 As Integer)
-    End Sub
 
     Public Property Abmessung As Object
 
@@ -414,8 +393,6 @@ Partial Class PVModul
     Public Property Richtung As Global.Galnelio.Typ.Richtung
 
     Public Property RasterPosition As Object
-
-    Public Property StrangPosition As Integer
 
     Public Property StrangVerschaltungsIndex As Integer
 
@@ -743,6 +720,107 @@ Partial Class PVModul
     Public Function GetGraphicPathPVModule(ByVal p_Position_mm As PointF, ByVal p_Size_mm As SizeF) As Drawing2D.GraphicsPath
         Return Me.GetGraphicsPath_mm(p_Position_mm, p_Size_mm)
     End Function
+
+    ' The module's string values under the names the wiring uses.
+
+    ''' <summary>Running number of the module's string (StrangNummerFortlaufend).</summary>
+    Public Property NummerStrang As Integer
+        Get
+            Return Me.StrangNummerFortlaufend
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerFortlaufend = value
+        End Set
+    End Property
+
+    Public Property StrangNummer As Integer
+        Get
+            Return Me.StrangNummerFortlaufend
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerFortlaufend = value
+        End Set
+    End Property
+
+
+    ''' <summary>Number of the string at its inverter (StrangNummerWR).</summary>
+    Public Property NummerString As Integer
+        Get
+            Return Me.StrangNummerWR
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerWR = value
+        End Set
+    End Property
+
+
+    ''' <summary>Position of the module in its string (StrangVerschaltungFortlaufendeModulnummer).</summary>
+    Public Property PositionInStrang As Integer
+        Get
+            Return Me.StrangVerschaltungFortlaufendeModulnummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangVerschaltungFortlaufendeModulnummer = value
+        End Set
+    End Property
+
+    Public Property StrangPosition As Integer
+        Get
+            Return Me.StrangVerschaltungFortlaufendeModulnummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangVerschaltungFortlaufendeModulnummer = value
+        End Set
+    End Property
+
+    Public Sub setStrangPosition(ByVal p_Position As Integer)
+        Me.StrangVerschaltungFortlaufendeModulnummer = p_Position
+    End Sub
+
+
+    ''' <summary>Direction the string runs through the module (StrangVerschaltungAuslegungsRichtung).</summary>
+    Public Property Orientierung As Galnelio.Typ.Richtung
+        Get
+            Return Me.StrangVerschaltungAuslegungsRichtung
+        End Get
+        Set(ByVal value As Galnelio.Typ.Richtung)
+            Me.StrangVerschaltungAuslegungsRichtung = value
+        End Set
+    End Property
+
+    Public Property Auslegungsrichtung As Galnelio.Typ.Richtung
+        Get
+            Return Me.StrangVerschaltungAuslegungsRichtung
+        End Get
+        Set(ByVal value As Galnelio.Typ.Richtung)
+            Me.StrangVerschaltungAuslegungsRichtung = value
+        End Set
+    End Property
+
+
+    ''' <summary>Takes back the marking of the module.</summary>
+    Public Sub reSetHighLight()
+        Me.Markiert = False
+    End Sub
+
+
+    ''' <summary>
+    ''' Gives the module all string values of another (used when two modules are swapped): its
+    ''' position in the string, string number, inverter, string number at the inverter, MPPT,
+    ''' the X of its position in mm and the string direction.
+    ''' </summary>
+    Public Sub setModulAllenWertenZu(ByVal p_PositionInStrang As Integer, ByVal p_NummerStrang As Integer, _
+                                     ByVal p_Wechselrichter As Galnelio.Interface.Strangverschaltung.IWechselrichter, _
+                                     ByVal p_NummerString As Integer, ByVal p_MPPTNummer As Integer, ByVal p_PositionX_mm As Integer, _
+                                     ByVal p_Orientierung As Galnelio.Typ.Richtung, ByVal p_wurdeModulGetauscht As Boolean)
+        Me.PositionInStrang = p_PositionInStrang
+        Me.NummerStrang = p_NummerStrang
+        Me.Wechselrichter = p_Wechselrichter
+        Me.NummerString = p_NummerString
+        Me.MPPTNummer = p_MPPTNummer
+        Me.PositionInMM = New Point(p_PositionX_mm, Me.PositionInMM.Y)
+        Me.Orientierung = p_Orientierung
+    End Sub
 
 End Class
 

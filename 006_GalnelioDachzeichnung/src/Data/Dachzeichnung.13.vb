@@ -27,7 +27,7 @@ Namespace Data
       End If
 
       For Each modul As PVModul In ListePVModule
-        strangverschaltung.hinzufügen(modul.X, modul.SpannungssystemAnzahlSerielleModule, modul.Y, modul.Pol)
+        strangverschaltung.addItem(modul.WRNummer, modul.Wechselrichter, modul.StrangNummerWR, Color.FromArgb(modul.StrangColor))
       Next
 
       Return strangverschaltung

@@ -16,17 +16,24 @@ Partial Class PVModul
     Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
     Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
 
-    Public Property X As Object
-
-    Public Property SpannungssystemAnzahlSerielleModule As Object
-
-    Public Property Y As Object
-
-    Public Property Pol As Object
-
     Public Property IstModulVerschalten As Boolean
 
-    Public Sub SetzeSpannungsversorgung(ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As Object, ByVal p4 As Integer, ByVal p5 As Integer, ByVal p6 As Integer, ByVal p7 As Global.Galnelio.Typ.Richtung)
+    ''' <summary>
+    ''' Sets the module's string wiring (as the drawn module's setStrangverschaltung): colour,
+    ''' string number, inverter, string number at the inverter, inverter number, position in the
+    ''' string and direction; -1 and Nothing take the wiring back.
+    ''' </summary>
+    Public Sub SetzeSpannungsversorgung(ByVal p_StrangColor As Integer, ByVal p_StrangNummerFortlaufend As Integer, ByVal p_Wechselrichter As Object, _
+                                        ByVal p_StrangNummerWR As Integer, ByVal p_WRNummer As Integer, _
+                                        ByVal p_FortlaufendeModulnummer As Integer, ByVal p_AuslegungsRichtung As Global.Galnelio.Typ.Richtung)
+        m_StrangColor = p_StrangColor
+        m_StrangNummerFortlaufend = p_StrangNummerFortlaufend
+        m_Wechselrichter = TryCast(p_Wechselrichter, Galnelio.Interface.Strangverschaltung.IWechselrichter)
+        m_StrangNummerWR = p_StrangNummerWR
+        m_WRNummer = p_WRNummer
+        m_StrangVerschaltungFortlaufendeModulnummer = p_FortlaufendeModulnummer
+        m_StrangVerschaltungAuslegungsRichtung = p_AuslegungsRichtung
+        m_IstVerschaltet = p_StrangNummerFortlaufend > -1
     End Sub
 
     Public Property WechselrichterNr As Integer
@@ -66,6 +73,19 @@ Partial Class PVModul
     Public Property PVModulID As Object
 
     Public Property Version As Object
+
+    ''' <summary>The module's position: X and Y of its lower left corner in m.</summary>
+    Public ReadOnly Property X As Single
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m().X
+        End Get
+    End Property
+
+    Public ReadOnly Property Y As Single
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m().Y
+        End Get
+    End Property
 
 End Class
 
