@@ -13,33 +13,114 @@ Partial Class Modulfield
             New PointF(CSng((p_Control.LeftNachSchienenVerlaengerung_mm - p_minX_mm) / 1000), CSng((p_maxY_mm - p_Control.TopNachSchienenVerlaengerung_mm) / 1000))})
     End Sub
 
-    Public Property GetBreite_m As Integer
-
-    Public Property GetAnzahlModuleMitEcken As Object
-
-    Public Property GetModulGroesse_mm As Object
-
-    Public Property GetModulAbstand_mm As Object
-
-    Public Property Bezeichnung As Object
-
     Public Property Modultyp As Object
 
-    Public Property Left_m As Integer
+    ' The field's values under the names the drawing reads; they are the field's own properties.
 
-    Public Property Width_m As Integer
+    Public ReadOnly Property GetBreite_m As Single
+        Get
+            Return Me.Breite_m
+        End Get
+    End Property
 
-    Public Property Bottom_m As Integer
+    Public ReadOnly Property GetAnzahlModuleMitEcken As Integer
+        Get
+            Return Me.PVModuleNebeneinander
+        End Get
+    End Property
 
-    Public Property Height_m As Integer
+    Public ReadOnly Property GetModulGroesse_mm As Size
+        Get
+            Return Me.ModulAbmessungen_mm
+        End Get
+    End Property
 
-    Public Property IstHochkant As Object
+    Public ReadOnly Property GetModulAbstand_mm As Size
+        Get
+            Return Me.AbstandDerModule_mm
+        End Get
+    End Property
 
-    Public Property AnzahlZeilen As Object
+    Public Property Bezeichnung As String
+        Get
+            Return Me.Name
+        End Get
+        Set(ByVal value As String)
+            Me.Name = value
+        End Set
+    End Property
 
-    Public Property AnzahlSpalten As Object
+    Public Property Left_m As Single
+        Get
+            Return Me.PositionHorizontal_m
+        End Get
+        Set(ByVal value As Single)
+            Me.PositionHorizontal_m = value
+        End Set
+    End Property
 
-    Public Property Abstand_mm As Object
+    Public Property Width_m As Single
+        Get
+            Return Me.Breite_m
+        End Get
+        Set(ByVal value As Single)
+            Me.Breite_m = value
+        End Set
+    End Property
+
+    Public Property Bottom_m As Single
+        Get
+            Return Me.PositionVertikal_m
+        End Get
+        Set(ByVal value As Single)
+            Me.PositionVertikal_m = value
+        End Set
+    End Property
+
+    Public Property Height_m As Single
+        Get
+            Return Me.Tiefe_m
+        End Get
+        Set(ByVal value As Single)
+            Me.Tiefe_m = value
+        End Set
+    End Property
+
+    Public Property IstHochkant As Boolean
+        Get
+            Return Me.IstHochformat
+        End Get
+        Set(ByVal value As Boolean)
+            Me.IstHochformat = value
+        End Set
+    End Property
+
+    Public Property AnzahlZeilen As Integer
+        Get
+            Return Me.PVModuleUebereinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.PVModuleUebereinander = value
+        End Set
+    End Property
+
+    Public Property AnzahlSpalten As Integer
+        Get
+            Return Me.PVModuleNebeneinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.PVModuleNebeneinander = value
+        End Set
+    End Property
+
+    Public Property Abstand_mm As Size
+        Get
+            Return Me.AbstandDerModule_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.AbstandDerModule_mm = value
+        End Set
+    End Property
 
 End Class
 
