@@ -20,11 +20,7 @@ Partial Class Kabel
         Me.buildContextMenu()
     End Sub
 
-    Public Property IsSelected As Boolean
-
     Public Property Spannungstraeger As Object
-
-    Public Property IstKabelSelektiert As Boolean
 
     Public Property KabelID As Object
 
@@ -40,20 +36,12 @@ Partial Class Kabel
         Return Nothing
     End Function
 
-    Public Function getTyp() As Object
-        Return Nothing
-    End Function
-
     Public Property Placed As Object
-
-    Public Property AnlegeArtDesKabels As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
 
     Public Sub SetDrawScale(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
     End Sub
 
     Public Property guid As Object
-
-    Public Property AnlegeArt As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
 
     Public Property IDAnschlussDose As Object
 
@@ -61,15 +49,66 @@ Partial Class Kabel
         Me.Selected = p_Selected
     End Sub
 
-    Public Property Selektiert As Boolean
-
 
     Public Property Nummer As Integer
 
-    Public Sub PointFinWaypoint_cmME_bearbeitung(ByVal p1 As System.Drawing.PointF, ByVal p2 As Single, ByVal p3 As Single, ByVal p4 As Single)
-    End Sub
-
     Public Property isKabelConnectedOrSpecial As Boolean
+
+    ' Selection under the names the drawing uses (Selected).
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property IstKabelSelektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+
+    ' How the cable was laid (wieWurdeKabelangelegt).
+
+    Public ReadOnly Property AnlegeArtDesKabels As enumAnlegeArtDesKabels
+        Get
+            Return Me.wieWurdeKabelangelegt
+        End Get
+    End Property
+
+    Public ReadOnly Property AnlegeArt As enumAnlegeArtDesKabels
+        Get
+            Return Me.wieWurdeKabelangelegt
+        End Get
+    End Property
+
+
+    ''' <summary>The cable's form (FormDesKabels).</summary>
+    Public Function getTyp() As enumFormDesKabels
+        Return Me.FormDesKabels
+    End Function
+
+
+    ''' <summary>Adds a waypoint to the cable's course (setKabelVerlaufspunkt).</summary>
+    Public Sub PointFinWaypoint_cmME_bearbeitung(ByVal p_Punkt As PointF, ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single, ByVal p_Faktor As Single)
+        Me.setKabelVerlaufspunkt(p_Punkt, CDec(p_OffsetX_cm), CDec(p_OffsetY_cm), CDec(p_Faktor))
+    End Sub
 
 End Class
 
