@@ -796,11 +796,7 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub UpdateDachobjektAuswahlControl()
-    End Sub
 
-    Public Sub UpdateModulAnzahl()
-    End Sub
 
 
     Public Sub UpdateModulListe()
@@ -2810,6 +2806,17 @@ Partial Public Class RoofElemente
     ''' <summary>Zeichnet das Bild an der Stelle in die Grafik.</summary>
     Public Sub keyControlGraphicsBoolean(ByVal p_Grafik As Graphics, ByVal p_Bild As Image, ByVal p_Position As Point)
         If p_Bild IsNot Nothing Then p_Grafik.DrawImage(p_Bild, p_Position)
+    End Sub
+
+
+    ''' <summary>Meldet die neue Zahl der Module.</summary>
+    Public Sub UpdateModulAnzahl()
+        RaiseEvent eventModulAnzahlChanged(Me, EventArgs.Empty, Me.ListePVModule.Count, False)
+    End Sub
+
+    ''' <summary>Meldet die neue Zahl der Dachobjekte.</summary>
+    Public Sub UpdateDachobjektAuswahlControl()
+        RaiseEvent eventDachobjektAnzahlChanged(Me, EventArgs.Empty, Me.ListeStoerObjekte.Count)
     End Sub
 
 End Class
