@@ -69,7 +69,7 @@ Partial Public Class RoofElemente
 		' Redoing the string wiring is skipped while one of the two string wiring modes is
 		' active.
 		If parentRoof.istModulbelegungGeaendert Then
-			If getDachmodus <> enumDachModus.Strangverschaltung AndAlso getDachmodus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
+			If DachModus <> enumDachModus.Strangverschaltung AndAlso DachModus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
 				aktualisiereStrangverschaltung()
 			End If
 		End If
@@ -141,7 +141,7 @@ Partial Public Class RoofElemente
 			' becomes a fraction, e.g. 150 gives 1.5.
 			If Me.istHintergrundbildGeladen Then
 				datenDachzeichnung.DachmodulMasstab = Me.DachmodulMasstabProzent / 100.0F
-				datenDachzeichnung.ZoomFaktor = Me.ZoomProzent / 100.0F
+				datenDachzeichnung.ZoomFaktor = Me.ScaleFactor / 100.0F
 				datenDachzeichnung.HintergrundbildZoomFaktor = Me.HintergrundbildZoomProzent / 100.0F
 				datenDachzeichnung.HintergrundbildTransparenz = Me.HintergrundbildTransparenzProzent / 100.0F
 			End If

@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
         Dim myData As New Data.Dachzeichnung
         ' The snapshot is taken before the geometry is copied, so the undo step keeps the old
         ' position and size.
-        myData = GetDachzeichnungData(myData, True, False)
+        myData = toDatenDachzeichnung(myData, True, False)
 
         ' If the new shape is not inside, the geometry is left unchanged and no undo step is
         ' raised, but Name and Hoehe were already copied.
@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
         End If
 
         Try
-            UpdateDachRegion()
+            UpdateRegion()
         Catch ex As Exception
             ' Errors are shown instead of rethrown, so the waiting sign is still hidden
             ' afterwards.
@@ -163,7 +163,7 @@ Partial Public Class RoofElemente
         End If
 
         Try
-            UpdateDachRegion()
+            UpdateRegion()
             UpdateDachobjektAuswahlControl()
         Catch ex As Exception
             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
@@ -213,7 +213,7 @@ Partial Public Class RoofElemente
 
         ' Only enabling recomputes the roof region; disabling leaves it as it is.
         If m_ListeStoerObjekte.Count > 0 Then
-            UpdateDachRegion()
+            UpdateRegion()
         End If
 
     End Sub
@@ -246,7 +246,7 @@ Partial Public Class RoofElemente
         Dim intIndex As Integer
 
         ' A locked drawing deletes nothing.
-        If IsLocked() Then
+        If gesperrt Then
             Return
         End If
 

@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
     Public Function getAbstandWegVonDerAnschlussDoseMalFactor() As Decimal
         ' Converts the fixed distance of 10 into parent-roof units, e.g. 10 * 2 / 4 = 5 when
         ' this panel's scale is 2 and the roof's is 4.
-        Return 10.0F * m_ScaleFactor / parentRoof.getScaleFactor
+        Return 10.0F * m_ScaleFactor / parentRoof.ScaleFactor
     End Function
 
 
@@ -112,7 +112,7 @@ Partial Public Class RoofElemente
         ' Anfang des Strangs
         prevModul = getModulMitKleinsterFortlaufenderStrangNummerAusListe(liste_pvModule)
         If prevModul IsNot Nothing Then
-            Me.KabelStrangAnfangAnlegen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
+            Me.AnfangsKabelErzeugen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         ' With zero or one module this loop does not run, so only start and end cables can be
@@ -121,19 +121,19 @@ Partial Public Class RoofElemente
             objAnschlussDose1 = RoofControlToPVModulToAnschlussDose(liste_pvModule(index).ID)
             objAnschlussDose2 = RoofControlToPVModulToAnschlussDose(liste_pvModule(index + 1).ID)
 
-            ' Portrait modules are linked with KableAnlegenUndVerbinden, landscape ones with
-            ' CreateKabelverbindung.
+            ' Portrait modules are linked with kabelAuslegungsVarianteEinzelModuelHochkant, landscape
+            ' ones with KabelAuslegungsVarianteEinzelModuleQuerkant.
             If p_ModuleHochkant Then
-                Me.KableAnlegenUndVerbinden(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
+                Me.kabelAuslegungsVarianteEinzelModuelHochkant(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
             Else
-                Me.CreateKabelverbindung(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
+                Me.KabelAuslegungsVarianteEinzelModuleQuerkant(objAnschlussDose1, objAnschlussDose2, liste_pvModule(index), liste_pvModule(index + 1), enumAnlegeArtDesKabels.Automatisch)
             End If
         Next
 
         ' Ende des Strangs
         prevModul = getModulMitGroessterFortlaufenderStrangNummerAusListe(liste_pvModule)
         If prevModul IsNot Nothing Then
-            Me.KabelStrangEndeAnlegen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
+            Me.EndKabelErzeugen(RoofControlToPVModulToAnschlussDose(prevModul.ID), p_ModuleHochkant, enumAnlegeArtDesKabels.Automatisch)
         End If
 
         Me.deSelectKabel()
@@ -146,8 +146,8 @@ Partial Public Class RoofElemente
     ''' </summary>
     Private Sub kabelAuslegungManuelVariante(p_AnschlussDoseModul1 As AnschlussDosePVModul, p_AnschlussDoseModul2 As AnschlussDosePVModul)
 
-        Dim pvModul1 As PVModul = getModulAnhandID(p_AnschlussDoseModul1.ModulID)
-        Dim pvModul2 As PVModul = getModulAnhandID(p_AnschlussDoseModul2.ModulID)
+        Dim pvModul1 As PVModul = getPVModulAusListe(p_AnschlussDoseModul1.ModulID)
+        Dim pvModul2 As PVModul = getPVModulAusListe(p_AnschlussDoseModul2.ModulID)
 
         ' nur Module desselben Wechselrichters und Strangs verbinden
         If pvModul1.WRnummer <> pvModul2.WRnummer OrElse pvModul1.StrangNummer <> pvModul2.StrangNummer Then
@@ -168,13 +168,13 @@ Partial Public Class RoofElemente
 
         ' The pre-edit state is raised only after all checks pass, so a refused connection
         ' saves no state.
-        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelManuellZeichnen, Me.listeKabel, Me.listeAnschlussDosenPVModul, getSelectedKabel)
+        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelManuellZeichnen, Me.listeKabel, Me.listeAnschlussDosenPVModul, DirectCast(getSelectedRaceway(), Controls.Kabel))
 
         ' The first module's orientation decides the cable style for both.
         If Me.istModulHochkant(pvModul1) Then
-            Me.KableAnlegenUndVerbinden(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            Me.kabelAuslegungsVarianteEinzelModuelHochkant(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
         Else
-            Me.CreateKabelverbindung(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            Me.KabelAuslegungsVarianteEinzelModuleQuerkant(p_AnschlussDoseModul1, p_AnschlussDoseModul2, pvModul1, pvModul2, enumAnlegeArtDesKabels.Benutzerdefiniert)
         End If
     End Sub
 

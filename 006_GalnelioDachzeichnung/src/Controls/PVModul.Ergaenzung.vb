@@ -1,0 +1,827 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class PVModul
+
+    ''' <summary>The module's drawn width; setting it sets the width of Size_cm.</summary>
+    Public Shadows Property Width As Integer
+        Get
+            Return MyBase.Width
+        End Get
+        Set(ByVal value As Integer)
+            Me.Size_cm = New SizeF(value, Me.Size_cm.Height)
+        End Set
+    End Property
+
+    ''' <summary>The module's drawn height; setting it sets the height of Size_cm.</summary>
+    Public Shadows Property Height As Integer
+        Get
+            Return MyBase.Height
+        End Get
+        Set(ByVal value As Integer)
+            Me.Size_cm = New SizeF(Me.Size_cm.Width, value)
+        End Set
+    End Property
+
+    ''' <summary>The module's own picture, drawn under the frame.</summary>
+    Public Function getDrawing2D() As Image
+        Return Me.getImage()
+    End Function
+
+    ''' <summary>The module's picture in the rack-system selection, if one is kept.</summary>
+    Public Property Bitmap_Sel As Bitmap
+
+    Public Property gFKategorie As enumGFKategorie = enumGFKategorie.Undefiniert
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' A module on p_Parent. p_Groesse is its drawn size (a Size; other values leave the size
+    ''' to be set later), the strang values start unassigned (-1, no inverter) until the string
+    ''' wiring sets them.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Groesse As Object, ByVal p_AddModul As delegateAddModulNachReferenzModul, _
+                   ByVal p_Hochkant As Object, ByVal p_StrangNummerFortlaufend As Object, ByVal p_StrangColor As Object, _
+                   ByVal p_StrangNummerWR As Object, ByVal p_Wechselrichter As Object, ByVal p_WRNummer As Object, _
+                   ByVal p_HoeheZ_m As Decimal, ByVal p_Modultyp As Object, ByVal p_Ausrichtung As Object)
+        MyBase.New()
+        Me.parentRoofElemente = p_Parent
+        m_delegateAddModulNachReferenzModul = p_AddModul
+        If TypeOf p_Groesse Is Size Then Me.Size = DirectCast(p_Groesse, Size)
+        If TypeOf p_Hochkant Is Boolean Then m_Hochkant = CBool(p_Hochkant)
+        If IsNumeric(p_StrangNummerFortlaufend) Then m_StrangNummerFortlaufend = CInt(p_StrangNummerFortlaufend)
+        If IsNumeric(p_StrangColor) Then m_StrangColor = CInt(p_StrangColor)
+        If IsNumeric(p_StrangNummerWR) Then m_StrangNummerWR = CInt(p_StrangNummerWR)
+        m_Wechselrichter = TryCast(p_Wechselrichter, Galnelio.Interface.Strangverschaltung.IWechselrichter)
+        If IsNumeric(p_WRNummer) Then m_WRNummer = CInt(p_WRNummer)
+        m_HoeheZ_m = p_HoeheZ_m
+        Me.ModulTyp = p_Modultyp
+        Me.Modulausrichtung = p_Ausrichtung
+    End Sub
+
+    ''' <summary>
+    ''' A module laid out from its normal (portrait) size in cm at the given location.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Bild As Object, ByVal p_AddModul As delegateAddModulNachReferenzModul, _
+                   ByVal p_GroesseNormalHochkant_cm As Object, ByVal p_Location As Object, ByVal p_Abstand As Object, _
+                   ByVal p_LocationNormal_px As Object, ByVal p_Hochkant As Boolean, _
+                   ByVal p_StrangNummerFortlaufend As Integer, ByVal p_StrangColor As Integer, ByVal p_StrangNummerWR As Integer, _
+                   ByVal p_Wechselrichter As Galnelio.Interface.Strangverschaltung.IWechselrichter, ByVal p_WRNummer As Integer, _
+                   ByVal p_HoeheZ_m As Decimal, ByVal p_Modultyp As Object, ByVal p_Ausrichtung As Object)
+        Me.New(p_Parent, Nothing, p_AddModul, p_Hochkant, p_StrangNummerFortlaufend, p_StrangColor, p_StrangNummerWR, _
+               p_Wechselrichter, p_WRNummer, p_HoeheZ_m, p_Modultyp, p_Ausrichtung)
+        If TypeOf p_Bild Is Image Then Me.BackgroundImage = DirectCast(p_Bild, Image)
+        If TypeOf p_GroesseNormalHochkant_cm Is SizeF Then Me.Size_cm = DirectCast(p_GroesseNormalHochkant_cm, SizeF)
+        If TypeOf p_Location Is Point Then Me.Location = DirectCast(p_Location, Point)
+        If TypeOf p_Abstand Is Size Then m_Modulabstand_mm = DirectCast(p_Abstand, Size)
+        If TypeOf p_LocationNormal_px Is Point Then Me.positionInPixel = DirectCast(p_LocationNormal_px, Point)
+    End Sub
+
+    ''' <summary>
+    ''' A module placed by the automatic layout at p_PositionInMM with the given vertical spacing.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Hochkant As Boolean, ByVal p_VertikalAbstand_mm As Decimal, _
+                   ByVal p_PositionInMM As Point, ByVal p_ExterneBerechnung As Object)
+        MyBase.New()
+        Me.parentRoofElemente = p_Parent
+        m_Hochkant = p_Hochkant
+        m_Modulabstand_mm = New Size(m_Modulabstand_mm.Width, CInt(p_VertikalAbstand_mm))
+        m_PositionInMM = p_PositionInMM
+    End Sub
+
+    Public Function ShiftTasteGedrueckt() As Boolean
+        Return Nothing
+    End Function
+
+    Public Property IsModuleSelect As Boolean
+
+    Public Property ParentGeneratorEinheit As Object
+
+    Public Property ToolTipText As Object
+
+    Public Property istMarkiert As Boolean
+
+    Public Property Moduldaten As Object
+
+    Public Property Size As System.Drawing.Size
+
+    Public Property WechselrichterSetzen As Object
+
+    Public Property IsSelectable As Boolean
+
+    Public Sub CreateGraphics()
+    End Sub
+
+    Public Sub ShowMenu()
+    End Sub
+
+    Public Sub OnSelectedChanged(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul, ByVal p2 As Boolean)
+    End Sub
+
+    Public Property zeichnungsModulgroesse As Object
+
+    Public Sub AddPVModul()
+    End Sub
+
+    Public Property getParent As Object
+
+    Public Property ModulGroesse As Object
+
+    Public Property textColor As System.Drawing.Color
+
+    Public Property colorBsp As Color
+
+    Public Function isStrangElement() As Boolean
+        Return Nothing
+    End Function
+
+    Public Property colorStrangFirstPdf As Color
+
+    Public Property bgColorStrangNotSet As System.Drawing.Brush
+
+    Public Property bgStrang As System.Drawing.Brush
+
+    Public Property textBrush As System.Drawing.Brush
+
+    Public Property colorStrangNotSet As System.Drawing.Color
+
+    Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
+    End Sub
+
+    Public Property ImSichtbarenBereich As Boolean
+
+    Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
+        Return Nothing
+    End Function
+
+    Public Sub updateImageStrangverschaltung()
+    End Sub
+
+    Public Function NormiereWinkel(ByVal p1 As Double) As Double
+        Return Nothing
+    End Function
+
+    Public Property SizeScaled As System.Drawing.SizeF
+
+    Public Sub setzeContextMenu(ByVal p1 As System.Windows.Forms.ContextMenu)
+    End Sub
+
+    Public Property Info As Object
+
+    Public Function getPositionForRaster() As System.Drawing.Point
+        Return Nothing
+    End Function
+
+    Public Sub zeigeVerschiebung(ByVal p1 As Integer, ByVal p2 As Integer)
+    End Sub
+
+    Public Sub SetContextMenu(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul)
+    End Sub
+
+    Public Property LocationMM As System.Drawing.PointF
+
+    Public Property SizeMM As System.Drawing.SizeF
+
+    Public Property PVAusrichtung As Object
+
+    Public Property WidthMM As Single
+
+    Public Property HeightMM As Single
+
+    Public Property TopLeftCorner_mm As Object
+
+    Public Function GetModulNahAnMausPosition() As System.Drawing.Point
+        Return Nothing
+    End Function
+
+    Public Property RectAreaInMMx10 As System.Drawing.RectangleF
+
+    Public Property RightBottom As Object
+
+    Public Sub VerschattungAktualisieren()
+    End Sub
+
+    Public Sub ChangeControllable(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property index As Integer
+
+    Public Property GeneratorEinheit As Object
+
+    Public Property MPPTNummer As Integer
+
+    Public Property Markiert As Boolean
+
+    Public Property Tag As Object
+
+    Public Property PositionImRaster As Object
+
+    Public Sub AddQuerlattung(ByVal p1 As Object)
+    End Sub
+
+    Public Sub UpdateModul(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point)
+    End Sub
+
+    Public Property Position As Object
+
+    Public Property ModulSize As System.Drawing.SizeF
+
+    Public Property IstSichtbar As Boolean
+
+    Public Property KantenAbstand As Integer
+
+    Public Property LabelID As Integer
+
+    Public Property GetPositonInCM As System.Drawing.Point
+
+    Public Property setSelected As Boolean
+
+    ''' <summary>The generator unit the module belongs to (PvGeneratorEinheit under the name the drawing uses).</summary>
+    Public Property parentRect As IGeneratorEinheit
+        Get
+            Return Me.PvGeneratorEinheit
+        End Get
+        Set(ByVal value As IGeneratorEinheit)
+            Me.PvGeneratorEinheit = value
+        End Set
+    End Property
+
+    Public Property fi_internNumberWR As Integer
+
+    Public Property coordUnscaled As PointF
+
+    Public Property reihenFolge As Object
+
+    Public Property PVModulIdentifikation As Object
+
+    Public Property Kopie As Integer
+
+    Public Property ModulTyp As Object
+
+    Public Property getRechteck As Object
+
+    Public Property Raumposition_Ursprung As Object
+
+    Public Property Ausrichtung As Integer
+
+    Public Sub setContextMenuStrangverschaltung()
+    End Sub
+
+    Public Sub changeColor()
+    End Sub
+
+    Public Property siteLocation As Object
+
+    Public Property ModulNr As Object
+
+    Public Property Abmessung As Object
+
+    Public Property GetX As Integer
+
+    Public Property GetX2 As Integer
+
+    Public Property GetY2 As Integer
+
+    Public Property GetY As Integer
+
+    Public Property X As Integer
+
+    Public Property Y As Integer
+
+    Public Property Modulabstand As Object
+
+    Public Property Modulausrichtung As Object
+
+    Public Property positionInPixel As System.Drawing.Point
+
+    Public Property positionXInPixel As Single
+
+    Public Property positionYInPixel As Single
+
+    Public Sub Show()
+    End Sub
+
+    Public Property MitVerschattung As Boolean
+
+    Public Property MitStrangverschaltung As Boolean
+
+    Public Property TopmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Property LeftmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Property HeightMitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+
+    Public Sub Focus()
+    End Sub
+
+    Public Property isActiveModul As Boolean
+
+    Public Property pvmodul_name As String
+
+    Public Property ModulIndex As Integer
+
+    Public Sub setzeStatikBerechnungGueltig(ByVal p1 As Boolean)
+    End Sub
+
+    Public Sub aktiviereStatikBerechnung_memberReset()
+    End Sub
+
+    Public Property getModulabmessungenInCM_Horizontal As Single
+
+    Public Property getModulabmessungenInCM_Vertikal As Single
+
+    Public Property Anzahl As Object
+
+    Public Property Anstellwinkel As Object
+
+    Public Property gewaelterWR As Object
+
+    Public Property PVParkName As Object
+
+    Public Sub setRasterWerte(ByVal p1 As Object)
+    End Sub
+
+    Public Function getPosiAufLeinwand() As Object
+        Return Nothing
+    End Function
+
+    Public Property FortlaufendeNummer As Integer
+
+    Public Property Nummer As Object
+
+    Public Property NummerierungsRichtung As Global.Galnelio.Typ.Richtung
+
+    Public Property transparent As Boolean
+
+    Public Sub SetModulDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Boolean)
+    End Sub
+
+    Public Property ReflectionOn As Object
+
+    Public Property IntZusatzdaemmung As Object
+
+    Public Property ModulAussparungOben_cm As Object
+
+    Public Property ModulAussparungLinksRechts_cm As Object
+
+    Public Property HasCards As Boolean
+
+    Public Sub removeCards()
+    End Sub
+
+    Public Property InvNr As Object
+
+    Public Property StringNr As Object
+
+    Public Property PVModulID As Object
+
+    Public Property Version As Object
+
+    Public Property setModulTyp As Object
+
+    Public Property getPointsInMM As Object
+
+    Public Property angle_deg As Object
+
+    Public Property moved As Boolean
+
+    Public Property Rectangle As Object
+
+    Public Property Richtung As Global.Galnelio.Typ.Richtung
+
+    Public Property RasterPosition As Object
+
+    Public Property StrangVerschaltungsIndex As Integer
+
+    Public Property PositionY As Integer
+
+    Public Property PositionX As Integer
+
+    Public Sub onClick()
+    End Sub
+
+    Public Function getRegionRealOnRoof() As System.Drawing.Region
+        Return Nothing
+    End Function
+
+    Public Property sizeInPixel As System.Drawing.SizeF
+
+    Public Property isSpecialObject As Boolean
+
+    Public Property Modul As Integer
+
+    Public Property Spalte As Integer
+
+
+    ' Selection under the names the drawing uses; all are the item's Selected.
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property ModulIsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Function istSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+    Public Function getModulIstSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+
+    Public Sub Auswaehlen(ByVal p_Auswahl As Boolean)
+        Me.Selected = p_Auswahl
+    End Sub
+
+
+    Public Sub SetSelectedOhneBildUpdate(ByVal p_Selected As Boolean)
+        Me.SelectWithOutUpdate(p_Selected)
+    End Sub
+
+
+    ' The module's error flag (HasError).
+
+    Public Function getModulHatFehler() As Boolean
+        Return Me.HasError
+    End Function
+
+    Public Property istModulFehlerhaft As Boolean
+        Get
+            Return Me.HasError
+        End Get
+        Set(ByVal value As Boolean)
+            Me.HasError = value
+        End Set
+    End Property
+
+
+    ' The module's connection box (IDAnschlussDose).
+
+    Public Property AnschlussDoseID As Integer
+        Get
+            Return Me.IDAnschlussDose
+        End Get
+        Set(ByVal value As Integer)
+            Me.IDAnschlussDose = value
+        End Set
+    End Property
+
+    Public Sub SetAnschlussDoseId(ByVal p_ID As Integer)
+        Me.IDAnschlussDose = p_ID
+    End Sub
+
+
+    ' The module's ID (the item's ID).
+
+    Public Property ModulID As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
+
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
+
+    Public ReadOnly Property intID As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
+
+
+    ' The module's position in mm (PositionInMM).
+
+    Public Property Position_mm As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+    Public Property Pos_mm As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+    Public Property locationInMM As Point
+        Get
+            Return Me.PositionInMM
+        End Get
+        Set(ByVal value As Point)
+            Me.PositionInMM = value
+        End Set
+    End Property
+
+
+    ' Portrait or landscape (Hochkant).
+
+    Public Property IstHochformat As Boolean
+        Get
+            Return Me.Hochkant
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Hochkant = value
+        End Set
+    End Property
+
+    Public Property IstHochkant As Boolean
+        Get
+            Return Me.Hochkant
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Hochkant = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Querformat As Boolean
+        Get
+            Return Not Me.Hochkant
+        End Get
+    End Property
+
+    Public Sub ToggleAusrichtung()
+        Me.Hochkant = Not Me.Hochkant
+    End Sub
+
+
+    ' The gap to the next module in mm (ModulAbstand_mm).
+
+    Public Property AbstandInMM As Size
+        Get
+            Return Me.ModulAbstand_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.ModulAbstand_mm = value
+        End Set
+    End Property
+
+    Public Property modulAbstandInMM As Size
+        Get
+            Return Me.ModulAbstand_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.ModulAbstand_mm = value
+        End Set
+    End Property
+
+
+    Public Property Verschaltet As Boolean
+        Get
+            Return Me.IstVerschaltet
+        End Get
+        Set(ByVal value As Boolean)
+            Me.IstVerschaltet = value
+        End Set
+    End Property
+
+
+    Public Property Neigung_Grad As Double
+        Get
+            Return Me.NeigungGrad
+        End Get
+        Set(ByVal value As Double)
+            Me.NeigungGrad = value
+        End Set
+    End Property
+
+
+    Public Property WR_Index As Integer
+        Get
+            Return Me.WRNummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.WRNummer = value
+        End Set
+    End Property
+
+
+    ' The module's picture (the item's image).
+
+    Public Property ModulBild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property Bild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property Originalbild As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Property BackgroundImage As Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As Image)
+            Me.setImage(value)
+        End Set
+    End Property
+
+    Public Sub setModulBild(ByVal p_Bild As Image)
+        Me.setImage(p_Bild)
+    End Sub
+
+    Public Function getModulBildCopy() As Image
+        If Me.getImage() Is Nothing Then Return Nothing
+        Return CType(Me.getImage().Clone(), Image)
+    End Function
+
+
+    ' Redraw requests: the module draws its picture anew.
+
+    Public Sub Invalidate()
+        Me.updateImage()
+    End Sub
+
+    Public Sub Refresh()
+        Me.updateImage()
+    End Sub
+
+    Public Sub UpdateModulBild()
+        Me.updateImage()
+    End Sub
+
+    Public Sub drawImage()
+        Me.updateImage()
+    End Sub
+
+
+    Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
+    End Sub
+
+
+    Public Sub MarkiereFarbe(ByVal p_Markiert As Boolean)
+        Me.Markiert = p_Markiert
+    End Sub
+
+
+    ' The module's outline in mm (GetGraphicsPath_mm).
+
+    Public Function GetGraphicsPath(Optional ByVal p_Position_mm As Object = Nothing, Optional ByVal p_Size_mm As Object = Nothing) As Drawing2D.GraphicsPath
+        If TypeOf p_Position_mm Is PointF AndAlso TypeOf p_Size_mm Is SizeF Then Return Me.GetGraphicsPath_mm(DirectCast(p_Position_mm, PointF), DirectCast(p_Size_mm, SizeF))
+        If TypeOf p_Position_mm Is PointF Then Return Me.GetGraphicsPath_mm(DirectCast(p_Position_mm, PointF))
+        Return Me.GetGraphicsPath_mm()
+    End Function
+
+    Public Function GetGraphicPathPVModule(ByVal p_Position_mm As PointF, ByVal p_Size_mm As SizeF) As Drawing2D.GraphicsPath
+        Return Me.GetGraphicsPath_mm(p_Position_mm, p_Size_mm)
+    End Function
+
+    ' The module's string values under the names the wiring uses.
+
+    ''' <summary>Running number of the module's string (StrangNummerFortlaufend).</summary>
+    Public Property NummerStrang As Integer
+        Get
+            Return Me.StrangNummerFortlaufend
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerFortlaufend = value
+        End Set
+    End Property
+
+    Public Property StrangNummer As Integer
+        Get
+            Return Me.StrangNummerFortlaufend
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerFortlaufend = value
+        End Set
+    End Property
+
+
+    ''' <summary>Number of the string at its inverter (StrangNummerWR).</summary>
+    Public Property NummerString As Integer
+        Get
+            Return Me.StrangNummerWR
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerWR = value
+        End Set
+    End Property
+
+
+    ''' <summary>Position of the module in its string (StrangVerschaltungFortlaufendeModulnummer).</summary>
+    Public Property PositionInStrang As Integer
+        Get
+            Return Me.StrangVerschaltungFortlaufendeModulnummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangVerschaltungFortlaufendeModulnummer = value
+        End Set
+    End Property
+
+    Public Property StrangPosition As Integer
+        Get
+            Return Me.StrangVerschaltungFortlaufendeModulnummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangVerschaltungFortlaufendeModulnummer = value
+        End Set
+    End Property
+
+    Public Sub setStrangPosition(ByVal p_Position As Integer)
+        Me.StrangVerschaltungFortlaufendeModulnummer = p_Position
+    End Sub
+
+
+    ''' <summary>Direction the string runs through the module (StrangVerschaltungAuslegungsRichtung).</summary>
+    Public Property Orientierung As Galnelio.Typ.Richtung
+        Get
+            Return Me.StrangVerschaltungAuslegungsRichtung
+        End Get
+        Set(ByVal value As Galnelio.Typ.Richtung)
+            Me.StrangVerschaltungAuslegungsRichtung = value
+        End Set
+    End Property
+
+    Public Property Auslegungsrichtung As Galnelio.Typ.Richtung
+        Get
+            Return Me.StrangVerschaltungAuslegungsRichtung
+        End Get
+        Set(ByVal value As Galnelio.Typ.Richtung)
+            Me.StrangVerschaltungAuslegungsRichtung = value
+        End Set
+    End Property
+
+
+    ''' <summary>Takes back the marking of the module.</summary>
+    Public Sub reSetHighLight()
+        Me.Markiert = False
+    End Sub
+
+
+    ''' <summary>
+    ''' Gives the module all string values of another (used when two modules are swapped): its
+    ''' position in the string, string number, inverter, string number at the inverter, MPPT,
+    ''' the X of its position in mm and the string direction.
+    ''' </summary>
+    Public Sub setModulAllenWertenZu(ByVal p_PositionInStrang As Integer, ByVal p_NummerStrang As Integer, _
+                                     ByVal p_Wechselrichter As Galnelio.Interface.Strangverschaltung.IWechselrichter, _
+                                     ByVal p_NummerString As Integer, ByVal p_MPPTNummer As Integer, ByVal p_PositionX_mm As Integer, _
+                                     ByVal p_Orientierung As Galnelio.Typ.Richtung, ByVal p_wurdeModulGetauscht As Boolean)
+        Me.PositionInStrang = p_PositionInStrang
+        Me.NummerStrang = p_NummerStrang
+        Me.Wechselrichter = p_Wechselrichter
+        Me.NummerString = p_NummerString
+        Me.MPPTNummer = p_MPPTNummer
+        Me.PositionInMM = New Point(p_PositionX_mm, Me.PositionInMM.Y)
+        Me.Orientierung = p_Orientierung
+    End Sub
+
+End Class
+
+End Namespace

@@ -1,0 +1,36 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Data
+
+Partial Class RafterPoint
+
+    ''' <summary>The data of a drawn RafterPoint, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
+    Public Sub New(ByVal p_Control As Controls.RafterPoint, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
+        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+    End Sub
+
+    Public Property IsSet As Boolean
+
+    Public Property IsUsed As Boolean
+
+    Public Property typ As Object
+
+    Public ReadOnly Property GetIsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
+
+    Public ReadOnly Property GetiId As Integer
+        Get
+            Return Me.ID
+        End Get
+    End Property
+
+    Public Property IdHorizontal As Integer
+
+    Public Property IdVertikal As Integer
+
+End Class
+
+End Namespace
