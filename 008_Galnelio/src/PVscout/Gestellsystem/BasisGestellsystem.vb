@@ -33,7 +33,7 @@ Namespace PVscout.Gestellsystem
         ''' Reachable only through the interface. It ignores the maximum roof-structure spacing and
         ''' the direction flag and returns the first-dimension anchor spacing, which is 1 m here.
         ''' </summary>
-        Private ReadOnly Property Abstand_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements IEindimensionalesGestellsystem.Abstand_m
+        Private ReadOnly Property Abstand_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
             End Get
@@ -43,7 +43,7 @@ Namespace PVscout.Gestellsystem
         ''' Takes millimetres and stores metres, e.g. 22 mm becomes 0.022 m, the same value the
         ''' constructors use as the default.
         ''' </summary>
-        Public Sub setzeModulAbstaend_mm(p_vertikalerAbstand_mm As Decimal, p_horitzontalerAbstand_mm As Decimal, p_Endklemmabstand_mm As Decimal) Implements IGestellsystem.setzeModulAbstaend_mm
+        Public Sub setzeModulAbstaend_mm(p_vertikalerAbstand_mm As Decimal, p_horitzontalerAbstand_mm As Decimal, p_Endklemmabstand_mm As Decimal)
             m_vertikalModulAbstaend_m = p_vertikalerAbstand_mm / 1000
             m_horizontalModulAbstaend_m = p_horitzontalerAbstand_mm / 1000
             m_endKlemmabstand_m = p_Endklemmabstand_mm / 1000

@@ -535,7 +535,7 @@ Namespace PVscout.Gestellsystem.Calnovia
       End Get
     End Property
 
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal Implements IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
       Get
         ' Maximum hook spacing along the first dimension, looked up from the carrier rail's static
         ' table by roof slope, module height, wind pressure and ground snow load.
@@ -580,7 +580,7 @@ Namespace PVscout.Gestellsystem.Calnovia
       End Get
     End Property
 
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal Implements IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
       Get
         Dim l_AbstandBodenschiene As Decimal
         Dim l_AbstandHaken As Decimal

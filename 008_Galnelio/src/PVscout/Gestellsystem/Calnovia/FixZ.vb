@@ -42,7 +42,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "Interface: IEindimensional"
 
-    Private ReadOnly Property IEindimensionalesGestellsystem_HorizontalAbstand_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HorizontalAbstand_m
+    Private ReadOnly Property IEindimensionalesGestellsystem_HorizontalAbstand_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
         Get
             ' Through the interface the horizontal spacing is the maximum fixing spacing, not the
             ' module gap given by the default property below.

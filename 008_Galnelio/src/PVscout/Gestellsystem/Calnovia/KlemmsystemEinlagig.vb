@@ -32,7 +32,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 #Region "Properties"
 
         Private ReadOnly Property IEindimensionalesGestellsystem_Item(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Item
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' Only p_Hochkant is used; the maximum DK spacing and DK_Vertikal arguments are
                 ' ignored.

@@ -141,7 +141,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The spacing comes from the module carrier rail's load table, keyed by roof
                 ' pitch, module height for the orientation, wind pressure and ground snow load.
@@ -203,7 +203,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         ''' Wenn <paramref name="p_Hochkant"/> ist, kann hier der maximale Mittelabstand der
         ''' Klemmen abgefragt werden.
         ''' </summary>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 ' This uses the base rail's load table with the same keys as the first dimension.
                 ' GrundTraegerschienentyp must be set before this is read.
