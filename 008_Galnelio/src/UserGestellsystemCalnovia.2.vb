@@ -8,7 +8,7 @@ Partial Public Class UserGestellsystemCalnovia
     ''' Shadows the inherited control Parent with a typed reference to the owning form. It does not
     ''' change which container the control sits in.
     ''' </summary>
-    Public Shadows Property Parent() As FrmGestellsystem
+    Public Shadows Property Parent() As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
         Get
             Return m_Parent
         End Get
@@ -229,7 +229,7 @@ Partial Public Class UserGestellsystemCalnovia
     ''' Fills the angle editor only. On flat-roof AluGrid systems the radio buttons override this
     ''' value.
     ''' </summary>
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
         Me.uneAnstellwinkel.Value = CDec(p_Winkel)
     End Sub
 

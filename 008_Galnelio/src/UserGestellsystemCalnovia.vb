@@ -6,7 +6,7 @@ Partial Class UserGestellsystemCalnovia
     ''' rack, a new one is built and shown instead. Errors are never rethrown: they are shown in a
     ''' message box, and the controls filled so far keep their values.
     ''' </summary>
-    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung)
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
         Try
 
             '' Comboboxevents ist schuld

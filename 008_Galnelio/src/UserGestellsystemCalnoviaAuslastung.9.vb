@@ -218,7 +218,7 @@ ProfilAuswahlZuruecksetzen:
 
     End Sub
 
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
     End Sub
 
     Private Sub userRegisterkarten_SelectedIndexChangedRegister(ByVal p_sender As Object, ByVal p_selectedIndex As String)

@@ -4,7 +4,7 @@ Public Class UserGestellsystemDummy
 
     Private m_Parent As FrmGestellsystem
 
-    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.ueberschreibeIGestellsystemAufGUI
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
         Me.labVorwort.Text = PVscout.Sprache.Sprache.getText("GestellsystemVorwort")
 
         ' Me.Parent is this class's own property, not the container control. It must be assigned
@@ -117,7 +117,7 @@ Public Class UserGestellsystemDummy
     End Function
 
     'Zeigt den aktuellen Anstellwinkel im Formular an
-    Public Sub initAnstellwinkel(ByVal p_winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
         Me.numAnstellwinkel_grad.Value = +p_winkel
     End Sub
 
