@@ -31,6 +31,13 @@ Namespace Calnovia.Typ
 
         Public Shared FixZ As Gestellsystem
 
+        ''' <summary>
+        ''' Alle Gestellsysteme von Calnovia.
+        ''' </summary>
+        Public Shared Function getValue() As List(Of Gestellsystem)
+            Return New List(Of Gestellsystem) From {AluGrid, SingleFix, AluGridPlus, AluGrid100, AluGrid100Plus, FixZ}
+        End Function
+
 #End Region
 
 #Region "Constructor"
