@@ -215,7 +215,7 @@ Partial Public Class FrmMain : Inherits Form
         Dim menueElement As ToolStripMenuItemProjektverlauf
         Dim parentMenuItemfertig As Boolean = False
 
-        menueOpenFiles.DropDownItems.Clear()
+        mIDateiProjektVerlauf.DropDownItems.Clear()
 
         Try
             Serialisation(Of ProjektverlaufListe).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(True), vorhandeneOffertenObjekt, enumSerialisationType.Projektverlauf, False)
@@ -224,14 +224,14 @@ Partial Public Class FrmMain : Inherits Form
                 Dim index As Integer = 0
                 For Each vorhandeneOfferte In vorhandeneOffertenObjekt.List
 
-                    If vorhandeneOfferte.Benutzer = My.User.Name Then
+                    If vorhandeneOfferte.User = My.User.Name Then
 
-                        If File.Exists(vorhandeneOfferte.Pfad) Then
+                        If File.Exists(vorhandeneOfferte.Name) Then
                             parentMenuItemfertig = True
 
                             menueElement = New ToolStripMenuItemProjektverlauf
 
-                            pfad = vorhandeneOfferte.Pfad
+                            pfad = vorhandeneOfferte.Name
 
                             ' Keeps the last 37 characters behind "...", so the text is at most 40
                             ' characters. For example, a 55-character path shows as "..." plus its
@@ -242,11 +242,11 @@ Partial Public Class FrmMain : Inherits Form
 
                             menueElement.Text = pfad
                             ' Tag holds the full path, because Text may be shortened.
-                            menueElement.Tag = vorhandeneOfferte.Pfad
-                            menueElement.ToolTipText = vorhandeneOfferte.Pfad & ")" & vorhandeneOfferte.Datum.ToString()
+                            menueElement.Tag = vorhandeneOfferte.Name
+                            menueElement.ToolTipText = vorhandeneOfferte.Name & ")" & vorhandeneOfferte.From.ToString()
 
                             AddHandler menueElement.Click, AddressOf mIProjektVerlaufDateiProjektOpem_Click
-                            menueOpenFiles.DropDownItems.Add(menueElement)
+                            mIDateiProjektVerlauf.DropDownItems.Add(menueElement)
                         Else
                             vorhandeneOfferte = Nothing
                             ' Removes the entry whose file is gone, saves the shortened list and
@@ -274,12 +274,12 @@ Partial Public Class FrmMain : Inherits Form
         End Try
 
         ' Enabled only when at least one existing file of the current user was added.
-        menueOpenFiles.Enabled = parentMenuItemfertig
+        mIDateiProjektVerlauf.Enabled = parentMenuItemfertig
         ToolStripMenuItem_ProjektMappe.Enabled = parentMenuItemfertig
 
         ' In the demo version both menus stay disabled whatever the history holds.
         If isDemoVersion() Then
-            menueOpenFiles.Enabled = False
+            mIDateiProjektVerlauf.Enabled = False
             ToolStripMenuItem_ProjektMappe.Enabled = False
         End If
 

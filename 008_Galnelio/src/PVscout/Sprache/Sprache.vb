@@ -5,6 +5,7 @@ Namespace PVscout.Sprache
     ''' über Galnelio.Sprache.Sprache und hält die Textschlüssel, die die Typen des Programms nennen.
     ''' </summary>
     Public Class Sprache
+        Inherits Galnelio.Sprache.Sprache
 
         Public Const Klemmsysteme_ALUMINIUM As String = "Klemmsysteme_ALUMINIUM"
         Public Const Klemmsysteme_ALUMINIUM_ELOXIERT As String = "Klemmsysteme_ALUMINIUM_ELOXIERT"
@@ -31,6 +32,10 @@ Namespace PVscout.Sprache
 
         Public Shared Function getText(ByVal p_TextKey As String) As String
             Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+        End Function
+
+        Public Shared Function getText(ByVal p_TextNr As Integer) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextNr)
         End Function
 
         ''' <summary>
