@@ -17,6 +17,15 @@ Partial Public Class BillOfMaterials
     Public Const StuecklisteSpaltenNameEinzelpreis As String = "Einzelpreis"
     Public Const StuecklisteSpaltenNameGesamtpreis As String = "Gesamtpreis"
 
+    ' XML names of the bill: its attributes, and the wrapper and item elements that the
+    ' XmlSerializer writes for the item list in WriteXml. GMDC_ is the element of older files.
+    Private Const MAME_ As String = "Name"
+    Private Const ROID_ As String = "RoofID"
+    Private Const FIID_ As String = "FieldID"
+    Private Const STEM_ As String = "ArrayOfBillOfMaterialsItem"
+    Private Const SMID_ As String = "BillOfMaterialsItem"
+    Private Const GMDC_ As String = "GMDC_"
+
     <System.ComponentModel.DefaultValue(GetType(String), "")> _
     Private m_Name As String
     ''' <summary>

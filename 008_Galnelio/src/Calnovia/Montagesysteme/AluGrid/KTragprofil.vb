@@ -4,7 +4,7 @@ Imports Calnovia.Artikel
 Imports Calnovia.Modul
 Imports Galnelio.Interface
 Imports Galnelio.Typ
-Imports Berechnungen
+Imports Calnovia.Montagesysteme.AluGrid.Berechnungen
 Namespace Calnovia.Montagesysteme.AluGrid
 ''' <summary>
 ''' Definiert das Endstück für das Modultragprofil.
