@@ -29,6 +29,13 @@ Namespace Galnelio.Artikel
         Private m_Eigenverbrauch_W As Decimal
         Private m_DCFreischalter As Boolean
         Private m_ListMPPTracker As List(Of IMPPTracker)
+        Private m_WechselrichterTechnologie As Galnelio.Typ.WechselrichterTechnologie = Galnelio.Typ.WechselrichterTechnologie.UNBEKANNT
+        Private m_Outdoor As Boolean
+        Private m_IstAktuellLautPhoton As Boolean
+        Private m_CosPhi As Double = 1.0
+        Private m_Laenderfreigabe As Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe
+        Private m_WrMitPvSpeicher As Boolean
+        Private m_KombinierbarePvSpeicher As List(Of String)
 
         Public Sub New()
             MyBase.New()
@@ -59,6 +66,13 @@ Namespace Galnelio.Artikel
                     m_Einschaltleistung_W = .m_Einschaltleistung_W
                     m_Eigenverbrauch_W = .m_Eigenverbrauch_W
                     m_DCFreischalter = .m_DCFreischalter
+                    m_WechselrichterTechnologie = .m_WechselrichterTechnologie
+                    m_Outdoor = .m_Outdoor
+                    m_IstAktuellLautPhoton = .m_IstAktuellLautPhoton
+                    m_CosPhi = .m_CosPhi
+                    m_Laenderfreigabe = .m_Laenderfreigabe
+                    m_WrMitPvSpeicher = .m_WrMitPvSpeicher
+                    If .m_KombinierbarePvSpeicher IsNot Nothing Then m_KombinierbarePvSpeicher = New List(Of String)(.m_KombinierbarePvSpeicher)
                     If .m_ListMPPTracker IsNot Nothing Then
                         For Each t As IMPPTracker In .m_ListMPPTracker
                             Dim l_Tracker As MPPTracker = TryCast(t, MPPTracker)
@@ -234,6 +248,76 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Bauart (mit oder ohne Transformator).</summary>
+        Public Property WechselrichterTechnologie As Galnelio.Typ.WechselrichterTechnologie
+            Get
+                Return m_WechselrichterTechnologie
+            End Get
+            Set(value As Galnelio.Typ.WechselrichterTechnologie)
+                m_WechselrichterTechnologie = value
+            End Set
+        End Property
+
+        ''' <summary>Gibt an, ob der Wechselrichter im Freien montiert werden darf.</summary>
+        Public Property Outdoor As Boolean
+            Get
+                Return m_Outdoor
+            End Get
+            Set(value As Boolean)
+                m_Outdoor = value
+            End Set
+        End Property
+
+        ''' <summary>Gibt an, ob der Wechselrichter laut Marktübersicht aktuell angeboten wird.</summary>
+        Public Property IstAktuellLautPhoton As Boolean
+            Get
+                Return m_IstAktuellLautPhoton
+            End Get
+            Set(value As Boolean)
+                m_IstAktuellLautPhoton = value
+            End Set
+        End Property
+
+        ''' <summary>Kleinster einstellbarer Leistungsfaktor cos phi.</summary>
+        Public Property CosPhi As Double
+            Get
+                Return m_CosPhi
+            End Get
+            Set(value As Double)
+                m_CosPhi = value
+            End Set
+        End Property
+
+        ''' <summary>Länder, für die der Wechselrichter freigegeben ist (Nothing: alle).</summary>
+        Public Property Laenderfreigabe As Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe
+            Get
+                Return m_Laenderfreigabe
+            End Get
+            Set(value As Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe)
+                m_Laenderfreigabe = value
+            End Set
+        End Property
+
+        ''' <summary>Gibt an, ob der Wechselrichter einen Speicher eingebaut hat.</summary>
+        Public Property WrMitPvSpeicher As Boolean
+            Get
+                Return m_WrMitPvSpeicher
+            End Get
+            Set(value As Boolean)
+                m_WrMitPvSpeicher = value
+            End Set
+        End Property
+
+        ''' <summary>Artikelnummern der Speicher, die mit dem Wechselrichter kombiniert werden können.</summary>
+        Public Property KombinierbarePvSpeicher As List(Of String)
+            Get
+                Return m_KombinierbarePvSpeicher
+            End Get
+            Set(value As List(Of String))
+                m_KombinierbarePvSpeicher = value
+            End Set
+        End Property
+
         Public ReadOnly Property AnzahlMppTracker As Integer Implements IWechselrichter.AnzahlMppTracker
             Get
                 If m_ListMPPTracker Is Nothing Then Return 0
@@ -402,6 +486,13 @@ Namespace Galnelio.Artikel
                 Case "Einschaltleistung_W" : m_Einschaltleistung_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "Eigenverbrauch_W" : m_Eigenverbrauch_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "DCFreischalter" : m_DCFreischalter = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "WechselrichterTechnologie"
+                    m_WechselrichterTechnologie = New Galnelio.Typ.WechselrichterTechnologie()
+                    m_WechselrichterTechnologie.ReadXml(p_reader)
+                Case "Outdoor" : m_Outdoor = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "IstAktuellLautPhoton" : m_IstAktuellLautPhoton = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "CosPhi" : m_CosPhi = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 1.0)
+                Case "WrMitPvSpeicher" : m_WrMitPvSpeicher = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "ListMPPTracker"
                     m_ListMPPTracker = New List(Of IMPPTracker)
                     If p_reader.IsEmptyElement Then
@@ -448,6 +539,15 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Einschaltleistung_W", XmlConvert.ToString(m_Einschaltleistung_W))
             p_writer.WriteElementString("Eigenverbrauch_W", XmlConvert.ToString(m_Eigenverbrauch_W))
             p_writer.WriteElementString("DCFreischalter", XmlConvert.ToString(m_DCFreischalter))
+            If m_WechselrichterTechnologie IsNot Nothing Then
+                p_writer.WriteStartElement("WechselrichterTechnologie")
+                m_WechselrichterTechnologie.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
+            p_writer.WriteElementString("Outdoor", XmlConvert.ToString(m_Outdoor))
+            p_writer.WriteElementString("IstAktuellLautPhoton", XmlConvert.ToString(m_IstAktuellLautPhoton))
+            p_writer.WriteElementString("CosPhi", XmlConvert.ToString(m_CosPhi))
+            p_writer.WriteElementString("WrMitPvSpeicher", XmlConvert.ToString(m_WrMitPvSpeicher))
             p_writer.WriteStartElement("ListMPPTracker")
             If m_ListMPPTracker IsNot Nothing Then
                 For Each t As IMPPTracker In m_ListMPPTracker

@@ -1,0 +1,18 @@
+Namespace Galnelio.PVGenerator.Encoding.CodePages
+
+    ''' <summary>
+    ''' Hidden strings of the inverter filter (its XML element names): decodes nothing, returns the
+    ''' number as text.
+    ''' </summary>
+    Public NotInheritable Class ansi8859_1
+
+        Private Sub New()
+        End Sub
+
+        Public Shared Function getstring(ByVal p_Nummer As Integer) As String
+            Return p_Nummer.ToString()
+        End Function
+
+    End Class
+
+End Namespace
