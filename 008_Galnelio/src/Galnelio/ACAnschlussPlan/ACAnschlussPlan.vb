@@ -1033,13 +1033,13 @@ Public Class ACAnschlussPlan
         Dim sicherung As Decimal = 0
 
         ' Liegt einer der Werte auf oder über der größten Stufe, wird die größte Stufe verwendet
-        If p_MaxVorsicherung >= CType(Konstanten.Sicherungsstufen, Decimal())(CType(Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1) Or
-           p_SummeNennstromVorsicherungKnoten >= CType(Konstanten.Sicherungsstufen, Decimal())(CType(Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1) Then
-            Return CType(Konstanten.Sicherungsstufen, Decimal())(CType(Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1)
+        If p_MaxVorsicherung >= CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())(CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1) Or
+           p_SummeNennstromVorsicherungKnoten >= CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())(CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1) Then
+            Return CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())(CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal()).GetLength(0) - 1)
         End If
 
         ' Selektive Stufe oberhalb der Vorsicherung suchen (höchstens zwei Stufen weiter)
-        For Each sicherungsstufe As Decimal In CType(Konstanten.Sicherungsstufen, Decimal())
+        For Each sicherungsstufe As Decimal In CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())
             If sicherungsstufe >= p_MaxVorsicherung Then
                 If uebersprungeneStufen = 2 Or sicherungsstufe >= selektivGrenze Then
                     sicherung = sicherungsstufe
@@ -1054,7 +1054,7 @@ Public Class ACAnschlussPlan
         If sicherung >= p_SummeNennstromVorsicherungKnoten Then Return sicherung
 
         ' Sonst die nächste Stufe oberhalb des Summennennstroms wählen
-        For Each sicherungsstufe As Decimal In CType(Konstanten.Sicherungsstufen, Decimal())
+        For Each sicherungsstufe As Decimal In CType(Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())
             If sicherungsstufe > p_SummeNennstromVorsicherungKnoten Then Return sicherungsstufe
         Next
 
@@ -1190,7 +1190,7 @@ Public Class ACAnschlussPlan
         Dim maxStrom_A As Decimal = getMaximalenACStromProUV(p_UV_ID)
         Dim maxSpannungsAbfall_anteil As Decimal = NormVorgaben.getMaximaleSpannungsabfall_prozent(getMaximalenACLeistungProUV(p_UV_ID)) / c_prozent
 
-        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Konstanten.KabelQuerschnittStufen, Decimal())
+        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal())
             If currentKabelQuerschnitt_qmm >= p_minQuerschnitt Then
                 ' über OHMsches Gesetz: Spannungsabfall = Leitungswiderstand * Max WR-Strom
                 If 2 * getKabellaengeAbUV_m(p_UV_ID) / (currentKabelQuerschnitt_qmm * getKabelmaterialAbUV_m(p_UV_ID).Kappa_m_pro_ohm_qmm) * maxStrom_A <= maxSpannungsAbfall_anteil * c_AusenleitungsSpannung_V Then
@@ -1211,7 +1211,7 @@ Public Class ACAnschlussPlan
         Dim maxStrom_A As Decimal = getMaximalenACStrom()
         Dim maxSpannungsAbfall_anteil As Decimal = NormVorgaben.getMaximaleSpannungsabfall_prozent(getMaximalenACLeistung()) / c_prozent
 
-        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Konstanten.KabelQuerschnittStufen, Decimal())
+        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal())
             If currentKabelQuerschnitt_qmm >= p_minQuerschnitt Then
                 ' über OHMsches Gesetz: Spannungsabfall = Leitungswiderstand * Max-Strom
                 If 2 * m_Hauptleitung.KabelLaenge_m / (currentKabelQuerschnitt_qmm * m_Hauptleitung.KabelMaterial.Kappa_m_pro_ohm_qmm) * maxStrom_A <= maxSpannungsAbfall_anteil * c_AusenleitungsSpannung_V Then
@@ -1233,7 +1233,7 @@ Public Class ACAnschlussPlan
         Dim maxStrom_A As Decimal = getMaximalenACStrom()
         Dim maxSpannungsAbfall_anteil As Decimal = NormVorgaben.getMaximaleSpannungsabfall_prozent(getMaximalenACLeistung()) / c_prozent
 
-        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Konstanten.KabelQuerschnittStufen, Decimal())
+        For Each currentKabelQuerschnitt_qmm As Decimal In CType(Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal())
             If currentKabelQuerschnitt_qmm >= p_minQuerschnitt Then
                 ' über OHMsches Gesetz: Spannungsabfall = Leitungswiderstand * Max-Strom
                 If 2 * m_Zaehlerleitung.KabelLaenge_m / (currentKabelQuerschnitt_qmm * m_Zaehlerleitung.KabelMaterial.Kappa_m_pro_ohm_qmm) * maxStrom_A <= maxSpannungsAbfall_anteil * c_AusenleitungsSpannung_V Then

@@ -240,7 +240,7 @@ Public Class ItemWechselrichter
 
         ' AnzahlEinspeisephasen must be nonzero, or Decimal division throws. For example, 6000 VA
         ' over 3 phases gives 2000 VA per phase before dividing by the line voltage.
-        Return leistungProPhase_W / CDec(Me.Wechselrichter.AnzahlEinspeisephasen) / c_AusenleitungsSpannung_V
+        Return leistungProPhase_W / CDec(Me.Wechselrichter.AnzahlEinspeisephasen) / ACAnschlussPlan.c_AusenleitungsSpannung_V
     End Function
     Public Function getWechselrichterACSicherung() As Decimal
 
@@ -271,7 +271,7 @@ Public Class ItemWechselrichter
             ' The drop across the outgoing and return conductors is 2·L·I/(κ·A). For example, 20
             ' m, κ 56, 4 mm² and 10 A give 40 / 224 · 10 ≈ 1.79 V, which is compared with the
             ' allowed fraction times c_AusenleitungsSpannung_V.
-            If 2 * Me.KabelLaenge_m / (kabelQuerschnitt_qmm * Me.KabelMaterial.Kappa_m_pro_ohm_qmm) * strom_A <= maximalerSpannungsabfall_Prozent * c_AusenleitungsSpannung_V Then
+            If 2 * Me.KabelLaenge_m / (kabelQuerschnitt_qmm * Me.KabelMaterial.Kappa_m_pro_ohm_qmm) * strom_A <= maximalerSpannungsabfall_Prozent * ACAnschlussPlan.c_AusenleitungsSpannung_V Then
                 ' A section qualifies only if it meets both the voltage-drop limit and the current
                 ' rating for this material and laying method.
                 If Elektrotechnik.NormVorgaben.getStrombelastbarkeit_A(Me.KabelMaterial, Me.KabelVerlegeart, kabelQuerschnitt_qmm) >= strom_A Then
