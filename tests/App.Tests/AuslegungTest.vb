@@ -86,6 +86,28 @@ Public Class AuslegungTest
     End Sub
 
     ''' <summary>
+    ''' Modulanzahl am Wechselrichter aus dem Leistungsverhältnis (90 bis 110 %), von Hand: ohne
+    ''' DC-Nennleistung ist PdcMax = 4600 VA / 0,96 = 4791,67 W; 4791,67 * 0,9 / 256 W = 16,85 gibt
+    ''' mindestens 17 Module, 4791,67 * 1,1 / 256 = 20,59 höchstens 20. Mit 5000 W DC-Nennleistung
+    ''' und cos phi 0,9 ist PdcMax = 4500 W: 15,82 gibt 16, 19,34 gibt 19.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulanzahl_aus_dem_Leistungsverhaeltnis()
+        Dim modul As PVModul = erzeugeModul()
+        Dim wr As PVscout.Artikel.Wechselrichter = erzeugeWechselrichter()
+        wr.EtaEuro_Absolute = 0.96D
+        Dim minAnz, maxAnz As Integer
+        ModAllgemein.calcGrenzenAufgrundDesLeistungsverhaeltnisses(modul, wr, 1D, 90D, 110D, minAnz, maxAnz)
+        Assert.Equal(17, minAnz)
+        Assert.Equal(20, maxAnz)
+
+        wr.PdcNenn_W = 5000D
+        ModAllgemein.calcGrenzenAufgrundDesLeistungsverhaeltnisses(modul, wr, 0.9D, 90D, 110D, minAnz, maxAnz)
+        Assert.Equal(16, minAnz)
+        Assert.Equal(19, maxAnz)
+    End Sub
+
+    ''' <summary>
     ''' Leitungsverlust einer Strangleitung (Kabelstrecke) von Hand: R = 2 * 25 m / (4 mm² * 56
     ''' m/(Ohm·mm²)) = 50 / 224 = 0,2232 Ohm (Hin- und Rückleiter); bei 8 A ist P = 8² * 0,2232 =
     ''' 14,29 W.
