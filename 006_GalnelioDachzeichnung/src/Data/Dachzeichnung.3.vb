@@ -114,10 +114,10 @@ Partial Public Class Dachzeichnung
 
         ' Liste der Punkte auf der Grundflaeche
         If Not (IsNothing(m_listeDachEckpunkte)) Then
-            p_writer.WriteStartElement("ListeEckpunkte")
-            ' Corner points are written in list order, each under its own Item element.
+            p_writer.WriteStartElement("ListeDachEckpunkte")
+            ' Corner points are written in list order, each under its own RoofPoint element.
             For Each i As RoofPoint In m_listeDachEckpunkte
-                p_writer.WriteStartElement("Item")
+                p_writer.WriteStartElement("RoofPoint")
                 i.writeXML(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -130,9 +130,9 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_listeDachEckpunkteOhneAusrichtungFuerFlachdach)) Then
             ' This is a second, separate set of flat roof corner points. It is saved alongside the
             ' first set, not in place of it.
-            p_writer.WriteStartElement("ListeEckpunkteOhneAusrichtungFuerFlachdach")
+            p_writer.WriteStartElement("listeDachEckpunkteOhneAusrichtungFuerFlachdach")
             For Each i As RoofPoint In m_listeDachEckpunkteOhneAusrichtungFuerFlachdach
-                p_writer.WriteStartElement("Item")
+                p_writer.WriteStartElement("RoofPoint")
                 i.writeXML(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -155,7 +155,7 @@ Partial Public Class Dachzeichnung
         m_writeToXml(p_writer, "ModulAusrichtungHochkant", m_ModulAusrichtungHochkant.ToString)
 
         ' Modulbild
-        m_writeToXml(p_writer, "ModulBild", m_ModulBild.ToString)
+        m_writeToXml(p_writer, "ModulBild", Helper.XML.ImageToXMLString(m_ModulBild))
 
         ' Hochsicken anzeigen ?
         m_writeToXml(p_writer, "HochsickenAnzeigen", m_HochsickenAnzeigen.ToString)
@@ -165,13 +165,12 @@ Partial Public Class Dachzeichnung
         m_writeToXml(p_writer, "Dachparallel", m_Dachparallel.ToString)
 
         ' Modultyp
-        If Not (IsNothing(Modultyp)) Then
-            ' Unlike the other single objects, the module type sits under the generic name Item
-            ' rather than a named element. Its concrete type name again comes first. Changing the
-            ' element name or its position changes the file layout.
-            p_writer.WriteStartElement("Item")
-            p_writer.WriteElementString("Type", Modultyp.GetType.AssemblyQualifiedName)
-            Modultyp.WriteXml(p_writer)
+        If Not (IsNothing(m_PVModul)) Then
+            ' The module type sits under PVModul with its concrete type name as the Type
+            ' attribute, as ReadXml reads it back.
+            p_writer.WriteStartElement("PVModul")
+            p_writer.WriteAttributeString("Type", m_PVModul.GetType.AssemblyQualifiedName)
+            m_PVModul.WriteXml(p_writer)
             p_writer.WriteEndElement()
         End If
 
@@ -342,7 +341,7 @@ Partial Public Class Dachzeichnung
         End If
 
         ' Groesse des Buegels
-        If Not (IsNothing(m_Buegel)) AndAlso m_Buegel.Length > 0 Then
+        If Not (IsNothing(m_Buegel)) AndAlso m_Buegel.Count > 0 Then
 
             ' Root
             p_writer.WriteStartElement("ListeGroesseBuegel")
@@ -423,9 +422,7 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_StartPositionZiegelRaster)) Then
             ' The tile grid start position is written last, after the scalar tile and start point
             ' values.
-            p_writer.WriteStartElement("StartPositionZiegelRaster")
-            m_StartPositionZiegelRaster.WriteXml(p_writer)
-            p_writer.WriteEndElement()
+            p_writer.WriteElementString("StartPositionZiegelRaster", m_StartPositionZiegelRaster.ToString())
         End If
 
     End Sub

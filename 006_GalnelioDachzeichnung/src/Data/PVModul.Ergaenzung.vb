@@ -1,0 +1,92 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Data
+
+Partial Class PVModul
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>The data of a drawn PVModul, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
+    Public Sub New(ByVal p_Control As Controls.PVModul, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
+        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+    End Sub
+
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
+    Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
+
+    Public Property IstModulVerschalten As Boolean
+
+    ''' <summary>
+    ''' Sets the module's string wiring (as the drawn module's setStrangverschaltung): colour,
+    ''' string number, inverter, string number at the inverter, inverter number, position in the
+    ''' string and direction; -1 and Nothing take the wiring back.
+    ''' </summary>
+    Public Sub SetzeSpannungsversorgung(ByVal p_StrangColor As Integer, ByVal p_StrangNummerFortlaufend As Integer, ByVal p_Wechselrichter As Object, _
+                                        ByVal p_StrangNummerWR As Integer, ByVal p_WRNummer As Integer, _
+                                        ByVal p_FortlaufendeModulnummer As Integer, ByVal p_AuslegungsRichtung As Global.Galnelio.Typ.Richtung)
+        m_StrangColor = p_StrangColor
+        m_StrangNummerFortlaufend = p_StrangNummerFortlaufend
+        m_Wechselrichter = TryCast(p_Wechselrichter, Galnelio.Interface.Strangverschaltung.IWechselrichter)
+        m_StrangNummerWR = p_StrangNummerWR
+        m_WRNummer = p_WRNummer
+        m_StrangVerschaltungFortlaufendeModulnummer = p_FortlaufendeModulnummer
+        m_StrangVerschaltungAuslegungsRichtung = p_AuslegungsRichtung
+        m_IstVerschaltet = p_StrangNummerFortlaufend > -1
+    End Sub
+
+    Public Property WechselrichterNr As Integer
+
+    Public Property StrangNr As Integer
+
+    Public Property AnschlussdoseID As Integer
+
+    Public Property getModulfeld As System.Drawing.Size
+
+    Public Property IstHochkant As Boolean
+
+    Public Property Hersteller As Object
+
+    Public Property Modulname As Object
+
+    Public Property Leistung_Wp As Object
+
+    Public Property Laenge_mm As Object
+
+    Public Property Breite_mm As Object
+
+    Public Property Dicke_mm As Object
+
+    Public Property Modulbezeichnung As Object
+
+    Public Property IsColumnmount As Boolean
+
+    Public Property Zusatzdaemmung As Object
+
+    Public Property ModulAussparungOben_cm As Object
+
+    Public Property Position_m As Object
+
+    Public Property ModulAussparungLinksRechts_cm As Object
+
+    Public Property PVModulID As Object
+
+    Public Property Version As Object
+
+    ''' <summary>The module's position: X and Y of its lower left corner in m.</summary>
+    Public ReadOnly Property X As Single
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m().X
+        End Get
+    End Property
+
+    Public ReadOnly Property Y As Single
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m().Y
+        End Get
+    End Property
+
+End Class
+
+End Namespace

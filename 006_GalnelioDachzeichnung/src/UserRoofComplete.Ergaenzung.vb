@@ -1,0 +1,480 @@
+Imports Galnelio.Dachzeichnung.Controls
+Imports Galnelio.Dachzeichnung.Data
+
+Partial Public Class UserRoofComplete
+
+
+
+    Public Property AnzahlModuleGesamt As Integer
+
+    Public Property ArtDerDachkonstruktion As Object
+
+    Public Property Ausrichtung As Object
+
+
+    Public Property BildGroesse As Single
+
+    Public Function Bild_Verkleinert(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+    Public Property BrushEinteilung As Brush
+
+    Public Property BrushFlaeche As Brush
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+
+    Public Function CalculateBucketSize(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Property ColorPen As Color
+
+
+    Public Property ContextMenuStrip_ModuleDrawArea As Object
+
+    Public Property Dachausrichtung As Object
+
+    Public Property Dachbezeichnung As Object
+
+    Public Property Dacheindeckung As Object
+
+    Public Property Dachform As Object
+
+    Public Property Dachinformation As Object
+
+    Public Property DachkonstruktionAnzeigen As Object
+
+    Public Property DachkonstruktionsTyp As Object
+
+    Public Property Dachneigung As Single
+
+    Public Sub Dachsicht_CalculateValues()
+    End Sub
+
+    
+
+    Public Property Drehwinkel As Single
+
+
+    Public Property Fusspunkt As Object
+
+    Public Property Gebaeudehoehe As Single
+
+    Public Property GeneratorMontageGestell As Object
+
+    Public Property GeneratorSubSelected As Object
+
+    Public Property GestellElementProdukt As Object
+
+    Public Function Gestellsystem() As Object
+        Return Nothing
+    End Function
+
+    Public Property GetDachart As Object
+
+
+
+    Public Property GetNeigung As Single
+
+    Public Function GetRoofpointBrush(ByVal p1 As Object) As Brush
+        Return Nothing
+    End Function
+
+    Public Function HoleGrundrissSatteldach() As Object
+        Return Nothing
+    End Function
+
+    Public Property HooksBrush As Brush
+
+    Public Sub InitUserRoofEditor(ByVal p1 As Object)
+    End Sub
+
+
+    Public Property IsInitialized As Boolean
+
+    Public Property IsLocked As Boolean
+
+    Public Property IsRandBearbeitbar As Boolean
+
+    Public Property IstFlachdach As Boolean
+
+    Public Property Lattenabstand As Single
+
+    
+
+
+    Public Property ModulMontage As Object
+
+    Public Property ModulsBrush As Brush
+
+    Public Property Montage As Object
+
+    Public Property Neigung_Grad As Single
+
+    Public Property Neigungswinkel As Single
+
+    Public Property ObjektGroesse As Single
+
+    Public Property Origin_X As Object
+
+    Public Property PVAusrichtung As Object
+
+
+    Public Property PfeilAnzeigen As Object
+
+    Public Property Proj_nVerschattetHaufigkeit As Object
+
+    Public Property ProjektID As Integer
+
+    Public Property Projekt As Object
+
+    Public Property RandLEDModul As RandLEDFeld
+
+
+
+    Public Property RoofAngle As Object
+
+    Public Property RoofBrush As Brush
+
+    Public Property ScaleFaktorUnterdachAussparung As Single
+
+    Public Property SchattenIndex As Integer
+
+
+
+    Public Property ShowDachkonstruktion As Boolean
+
+    Public Property ShowDetails As Boolean
+
+    Public Property ShowGrid As Boolean
+
+
+    Public Property ShowRoofpointInfo As Boolean
+
+
+    Public Property SnaplinesRefreshed As Boolean
+
+    ''' <summary>Schrittweite beim Verschieben mit den Pfeiltasten.</summary>
+    Public Property Spacing As Single = 1
+
+    Public Property Sparrenabstand As Single
+
+    Public Property Statikberechnung As Object
+
+    Public Property Statik As Object
+
+    Public Property StiftDicke As Object
+
+
+    Public Property SumWaste_mm As Single
+
+    Public Property SumWidth_mm As Single
+
+
+
+    Public Property Verschattung As Object
+
+    Public Property Verschiebung As PointF
+
+    Public Property X_Obj As Object
+
+    Public Property Zeichenflaeche As Object
+
+    Public Property Zeichnungsgroesse As SizeF
+
+    Public Property ZeigeGenordetesDach As Boolean
+
+    Public Property ZeigeGespiegeltesDach As Boolean
+
+
+    Public Property anzahlMPPTverschattungFrei_ist As Integer
+
+    Public Sub checkAlleElementeExaktPositioniert()
+    End Sub
+
+    Public Function checkRoofpointAreas() As Boolean
+        Return False
+    End Function
+
+    Public Function createAddIn(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property dachGroesse As SizeF
+
+    Public Property dachModus As Boolean
+
+    Public Sub displayModulhinzufuegen_Click()
+    End Sub
+
+    Public Property eigenschaft As Object
+
+    Public Function ermittleWechselrichterKonfiguration(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function everythingNeedsRecalc() As Object
+        Return Nothing
+    End Function
+
+    Public Property getBrushEckbereich As Brush
+
+
+
+    Public Function getBrushRafterpunkt(ByVal p1 As Object, ByVal p2 As Object) As Brush
+        Return Nothing
+    End Function
+
+    Public Property getBrushRandbereich As Brush
+
+
+
+    Public Property getDachelemente As Object
+
+    Public Property getDachkonstruktionsart As Object
+
+    Public Property getDachkonstruktion As Object
+
+    Public Property getFactorRoofcoordinateSystemMasstabForkeepingNotWholeContentInMinZoom As Single
+
+    Public Property getMaxDistanceY As Object
+
+
+    Public Property getPrimaerSystem As Object
+
+    Public Property getProjDachausrichtung_azimut As Object
+
+    Public Property getProjDachneigung As Single
+
+    Public Property getRoofLayoutCheckSum As Object
+
+    Public Property getTypeDachkonstruktion As Object
+
+    Public Property getroofarea As Object
+
+    Public Property hasPfettendach As Boolean
+
+    Public Property hatDkSeitenansicht As Boolean
+
+    Public Function isPvPlanerModus() As Boolean
+        Return False
+    End Function
+
+    Public Property isTrapeze As Boolean
+
+    Public Function isVorschau() As Boolean
+        Return False
+    End Function
+
+    Public Property istDachVeraendert As Boolean
+
+    Public Property istModulbelegungGeaendert As Boolean
+
+    Public Property kabelModus As Boolean
+
+    Public Property kwpDcMaxNeu As Object
+
+    Public Property mounting As Object
+
+    Public Property moveInTilesBool As Object
+
+    Public Property plainAzimuth As Object
+
+    Public Property relationToInner As Object
+
+
+    Public Property roofCovering As Object
+
+    Public Property roofPerspektive As Object
+
+    Public Property roofRotation As Object
+
+    Public Property roofType As Object
+
+    Public Sub setModulElementOpTransparent()
+    End Sub
+
+
+    Public Sub tasteSenden(ByVal p1 As Object)
+    End Sub
+
+    Public Property tempDach As Object
+
+    Public Property userOffset_upperLeft_IN_PIXEL As PointF
+
+    Public Property verz_x As Object
+
+    Public Property zoomStandart As Single
+
+
+
+    Private Shared Sub LogError(ByVal p_Text As String)
+        System.Diagnostics.Trace.WriteLine(p_Text)
+    End Sub
+
+    Public Property Auflager As Object
+
+    Public Property DachpunkteBearbeitbar As Object
+
+    Public Property DachpunkteVerschiebbar As Object
+
+    Public Property GestellsystemBearbeitbar As Object
+
+    Public Property Modus As Boolean
+
+
+    ''' <summary>Randfeld-Auswahl am Dach: meldet, wenn das Feld ausgewaehlt wird.</summary>
+    Public Class RandLEDFeld
+        Public Event LEDFieldSelected As EventHandler
+        Public Sub selectLEDField()
+            RaiseEvent LEDFieldSelected(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+
+    ''' <summary>Gegenfarbe zur Dachfarbe, damit Linien auf dem Dach sichtbar bleiben.</summary>
+    Public ReadOnly Property ColorInvert As Color
+        Get
+            Return Color.FromArgb(255 - Me.ColorRoof.R, 255 - Me.ColorRoof.G, 255 - Me.ColorRoof.B)
+        End Get
+    End Property
+
+    ''' <summary>True, wenn Umrandung und Dach dieselbe Farbe haben und die Umrandung nicht zu sehen waere.</summary>
+    Public Function ColorSameBrush(ByVal p_Dach As RoofElemente) As Boolean
+        Return Me.ColorBorder.ToArgb() = Me.ColorRoof.ToArgb()
+    End Function
+
+    ''' <summary>Farben der Verblechungen und Buegel.</summary>
+    Public Property BrushVerblechung As New VerblechungsFarben()
+
+    Public ReadOnly Property getBrushSchieneSelected As Brush
+        Get
+            Return New SolidBrush(Me.ColorGrundschieneSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushSchieneUnselected As Brush
+        Get
+            Return New SolidBrush(Me.ColorGrundschieneNichtSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushQuerschieneSelected As Brush
+        Get
+            Return New SolidBrush(Me.ColorModulTraegerSelektiert)
+        End Get
+    End Property
+
+    Public ReadOnly Property getBrushQuerschieneUnselected As Brush
+        Get
+            Return New SolidBrush(Me.ColorModulTraegerNichtSelektiert)
+        End Get
+    End Property
+
+
+    ''' <summary>Einstellungen der Darstellung: Module in der Gestellsystemansicht zeigen, Farbe der Dachkanten.</summary>
+    Public Class DarstellungsEinstellungen
+        Public Property ModuleImGestellsystemAnzeigen As Boolean = True
+        Public Property KantenFarbe As Color = Color.Black
+    End Class
+
+    Public Property Einstellungen As New DarstellungsEinstellungen()
+
+
+    Public Sub zoomen(ByVal p_Faktor As Single)
+        Me.RoofElemente1.zoomen(p_Faktor)
+    End Sub
+
+
+    Public Sub ShowRaster(ByVal p_Anzeigen As Boolean)
+        Me.m_WithRaster = p_Anzeigen
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    Public Sub ShowZiegelRaster(ByVal p_Anzeigen As Boolean)
+        Me.m_ZiegelRaster = p_Anzeigen
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    ''' <summary>Schaltet das Ziegelraster ein oder aus.</summary>
+    Public Sub UseRaster(ByVal p_Verwenden As Boolean)
+        Me.ShowZiegelRaster(p_Verwenden)
+    End Sub
+
+
+    ''' <summary>Zeigt das Bild mit Lineal und Koordinaten als Hintergrund des Steuerelements.</summary>
+    Public Sub Repaint(ByVal p_Bild As Bitmap)
+        Me.BackgroundImage = p_Bild
+    End Sub
+
+    Public Sub AktualisiereAnsicht()
+        Me.RoofElemente1.Invalidate()
+        Me.DrawCoordinate(False)
+    End Sub
+
+    ''' <summary>Uebernimmt die Daten der Dachzeichnung in das Steuerelement.</summary>
+    Public Sub AktualisiereDach(ByVal p_Daten As Data.Dachzeichnung)
+        Me.importDatenAusDatenDachzeichnung(p_Daten)
+    End Sub
+
+    ''' <summary>Die eingelesene Dachzeichnung wird die Dachzeichnung des Steuerelements.</summary>
+    Public Sub setzeDachInfo(ByVal p_Daten As Data.Dachzeichnung)
+        Me.DatenZeichnung = p_Daten
+    End Sub
+
+    ''' <summary>Leert die Elemente des Daches vor dem Einlesen.</summary>
+    Public Sub resetDachelemente()
+        Me.RoofElemente1.clearLists()
+        Me.RoofElemente1.clearDachobject()
+        Me.RoofElemente1.clearVerschattung()
+    End Sub
+
+    Public Sub UpdateStatus()
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    Public Sub StrangVerschaltungAktualisieren()
+        Me.RoofElemente1.Invalidate()
+    End Sub
+
+    ''' <summary>Setzt den Fokus auf das innere Steuerelement mit dem Namen.</summary>
+    Public Sub InnerFocus(ByVal p_Name As String)
+        Dim gefunden As Control() = Me.Controls.Find(p_Name, True)
+        If gefunden.Length > 0 Then gefunden(0).Focus()
+    End Sub
+
+    ''' <summary>Massstab 1:1 und Ansicht an den Anfang gerollt.</summary>
+    Public Sub ResetAnsichtAuf0()
+        Me.RoofElemente1.RoofZoomBack()
+        Me.RoofFrame.AutoScrollPosition = Point.Empty
+    End Sub
+
+    Public Sub aktualisierePVModul(ByVal p_PVModul As Galnelio.Interface.Zeichnung.IPVModul)
+        Me.RoofElemente1.Refresh()
+    End Sub
+
+End Class
