@@ -10,7 +10,17 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
         TaxDiagram,
         FixedCapitalDiagram,
         DirektverbrauchDiagram,
-        EinsparungDiagram
+        EinsparungDiagram,
+
+        // Die Namen, unter denen das Hauptprogramm die Diagramme wählt
+        Liquidity = LiquidityDiagram,
+        CashFlow = CashFlowDiagram,
+        Credit = CreditDiagram,
+        Depreciation = DepreciationDiagram,
+        Tax = TaxDiagram,
+        Investitioskosten = FixedCapitalDiagram,
+        Direktverbrauchsquote = DirektverbrauchDiagram,
+        ErloeseUndEinsparung = EinsparungDiagram
     }
 
     /// <summary>Übersichten des OverviewControl</summary>
@@ -20,7 +30,12 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
         Long,
         Medium,
         Lorsatix,
-        PVscout
+        PVscout,
+
+        // Die Namen, unter denen das Hauptprogramm die lange Übersicht wählt: ohne und mit
+        // Direktverbrauch (die PVscout-Übersicht zeigt Direktverbrauch und Direktvermarktung)
+        Long_PV = Long,
+        Long_Direktverbrauch = PVscout
     }
 
     /// <summary>Pläne des TableControl</summary>

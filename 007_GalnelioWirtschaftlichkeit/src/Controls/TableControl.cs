@@ -20,12 +20,39 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
         private TableType tableType;
         private Project project;
 
+        /// <summary>
+        /// die Fläche unter dem Plan: Lage, Größe und Hintergrundfarbe, mit der das Control den Plan
+        /// zeichnet (das Hauptprogramm färbt sie ein)
+        /// </summary>
+        public readonly Panel tablePanel = new Panel();
+
         public TableControl()
         {
             SetStyle(ControlStyles.UserPaint | ControlStyles.AllPaintingInWmPaint | ControlStyles.DoubleBuffer, true);
             UpdateStyles();
             BackColor = Color.White;
+            tablePanel.Location = tablePos;
+            tablePanel.BackColor = Color.White;
+            tablePanel.BackColorChanged += (sender, e) => Invalidate();
             TableType = TableType.financePlan;
+        }
+
+        /// <summary>der Finanzplan des Projekts</summary>
+        public FinancePlan Financeplan
+        {
+            get { return financePlan; }
+        }
+
+        /// <summary>die Erfolgsrechnung des Projekts</summary>
+        public ResultPlan ResultPlan
+        {
+            get { return resultPlan; }
+        }
+
+        /// <summary>der Liquiditätsplan des Projekts</summary>
+        public LiquidityPlan LiquidityPlan
+        {
+            get { return liquidityPlan; }
         }
 
         public TableType TableType
@@ -137,6 +164,7 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
                 using (Graphics graphics = CreateGraphics())
                 {
                     Size size = table.GetSize(plan);
+                    tablePanel.Size = size;
                     base.Size = new Size(size.Width + tablePos.X, size.Height + tablePos.Y);
                 }
             }
@@ -148,6 +176,8 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
             base.OnPaint(e);
             if (project != null && table != null)
             {
+                using (Brush brush = new SolidBrush(tablePanel.BackColor))
+                    e.Graphics.FillRectangle(brush, tablePanel.Bounds);
                 table.DemoVersion = Demoversion;
                 table.PaintTable(e.Graphics, tablePos, plan);
             }

@@ -310,7 +310,16 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 
             InitMeineEinspeiseverguetungsdaten();
 
-            return GetPayment(month_1_bis_12, year, type, size_kW);
+            return GetPayment(year, month_1_bis_12, type, size_kW);
+        }
+
+        /// <summary>
+        /// Die gesetzlich geförderte Einspeisevergütung (ct/kWh) nach Inbetriebnahmedatum, Anlagentyp
+        /// und Anlagengröße, wie GetPayment mit Vergütungsdatei.
+        /// </summary>
+        public decimal get_gefoerderte_einspeisevergütung_in_ct_je_kWh(int p_Jahr, int p_Monat, InstallationType p_Typ, decimal p_Anlagengroesse_kWp, string p_EinspeiseVerguetungsDateiPfad)
+        {
+            return GetPayment(p_Monat, p_Jahr, p_Typ, p_Anlagengroesse_kWp, p_EinspeiseVerguetungsDateiPfad) * 100M;
         }
 
 
