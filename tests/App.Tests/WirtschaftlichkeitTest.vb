@@ -64,6 +64,20 @@ Public Class WirtschaftlichkeitTest
     End Sub
 
     ''' <summary>
+    ''' Ohne Investitionskosten füllt die Analyse Diagramm und Tabelle aus einem leeren Projekt:
+    ''' das rechnet ohne Fehler, ohne Investition und ohne Kredit.
+    ''' </summary>
+    <Fact>
+    Public Sub AnalyseOhneInvestitionFuelltAusLeeremProjekt()
+        ModWirtschaftlichkeit.PanelDiagrammFuellen(New Projekt, False)
+        ModWirtschaftlichkeit.PanelTabelleFuellen(New Projekt, False)
+
+        Assert.Equal(0D, ModWirtschaftlichkeit.Diagramm.Project.InvestmentCosts())
+        Assert.Equal(0, ModWirtschaftlichkeit.Tabelle.Project.Financing.CreditCount)
+        Assert.Equal(ModWirtschaftlichkeit.Tabelle.Project.LastYear, ModWirtschaftlichkeit.Tabelle.Financeplan.YearEnd)
+    End Sub
+
+    ''' <summary>
     ''' Die Vergütung, die der Finanzierungsbildschirm für Inbetriebnahmejahr und -monat abfragt:
     ''' 10 kWp auf dem Dach im Juni 2010 bekommen nach EEG 39,14 ct/kWh; Jahr und Monat dürfen
     ''' dabei nicht vertauscht werden.

@@ -8,21 +8,21 @@ Namespace GUI.Service
         Implements IControlMultiLanguage
 
         Public Sub SchreibeWerte(p_Projekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
-            chkDirektverbrauch.Checked = p_Projekt.Eigenstromnutzung.Direktverbrauch
+            chkDirektverbrauch.Checked = p_Projekt.WirtEigenstromnutzung.Direktverbrauch
             ' Fills the start year choices from the commissioning year and runtime before the
             ' other fields are set.
-            SetStartJahre(p_Projekt.Allgemein.Inbetriebnahmejahr, p_Projekt.Allgemein.Laufzeit)
-            If p_Projekt.Eigenstromnutzung.Personenidentitaet = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Ja Then
+            SetStartJahre(p_Projekt.WirtProjektdaten.InbetriebnahmeJahr, p_Projekt.WirtProjektdaten.Nutzungsdauer)
+            If p_Projekt.WirtEigenstromnutzung.Personenidentitaet = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Ja Then
                 SetPersonenidentitaet(True)
             Else
                 SetPersonenidentitaet(False)
             End If
-            txtEinmaligeKosten.Text = CStr(p_Projekt.Eigenstromnutzung.EinmaligeKosten)
-            txtRegelmaessigeKosten.Text = CStr(p_Projekt.Eigenstromnutzung.RegelmaessigeKosten)
-            txtKostenNetzbezugsstrom.Text = CStr(p_Projekt.Eigenstromnutzung.KostenNetzbezugsstrom * 100D)
-            nudDirektverbrauchsquote.Value = p_Projekt.Eigenstromnutzung.DirektverbrauchsquoteJahr1
-            txtEEGUmlage.Text = CStr(p_Projekt.Eigenstromnutzung.EEGUmlage)
-            nudPreissteigerungNetzbezugsstrom.Value = p_Projekt.Eigenstromnutzung.PreissteigerungNetzbezugsstrom
+            txtEinmaligeKosten.Text = CStr(p_Projekt.WirtEigenstromnutzung.EinmaligeKosten)
+            txtRegelmaessigeKosten.Text = CStr(p_Projekt.WirtEigenstromnutzung.RegelmaessigeKosten)
+            txtKostenNetzbezugsstrom.Text = CStr(p_Projekt.WirtEigenstromnutzung.KostenNetzbezugsstrom * 100D)
+            nudDirektverbrauchsquote.Value = p_Projekt.WirtEigenstromnutzung.DirektverbrauchsQuote
+            txtEEGUmlage.Text = CStr(p_Projekt.WirtEigenstromnutzung.EEGUmlage_CtProkWh)
+            nudPreissteigerungNetzbezugsstrom.Value = p_Projekt.WirtEigenstromnutzung.PreissteigerungNetzbezugsstrom
         End Sub
 
         ''' <summary>
@@ -32,9 +32,9 @@ Namespace GUI.Service
             Dim e = New Galnelio.Wirtschaftlichkeit.Konverter.Eigenstromnutzung
             e.Direktverbrauch = chkDirektverbrauch.Checked
             ' CInt of Nothing gives 0, so a missing selection stores start year 0.
-            e.DirektverbrauchsquoteStartJahr = CInt(comboDirektverbrauchStartJahr.SelectedItem)
+            e.DirektverbrauchJahr = CInt(comboDirektverbrauchStartJahr.SelectedItem)
             ' With direct use switched off, the quota is stored as 0 whatever the spinner shows.
-            e.DirektverbrauchsquoteJahr1 = CDec(IIf(e.Direktverbrauch, nudDirektverbrauchsquote.Value, 0))
+            e.DirektverbrauchsQuote = CDec(IIf(e.Direktverbrauch, nudDirektverbrauchsquote.Value, 0))
             e.EinmaligeKosten = ToDecimal(txtEinmaligeKosten.Text)
             e.RegelmaessigeKosten = ToDecimal(txtRegelmaessigeKosten.Text)
             ' This undoes the display scaling from SchreibeWerte: an entry of 28 is stored as
@@ -47,7 +47,7 @@ Namespace GUI.Service
             Else
                 e.Personenidentitaet = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Nein
             End If
-            e.EEGUmlage = ToDecimal(txtEEGUmlage.Text)
+            e.EEGUmlage_CtProkWh = ToDecimal(txtEEGUmlage.Text)
             Return e
         End Function
 
