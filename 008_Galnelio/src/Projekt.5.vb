@@ -189,10 +189,10 @@ Partial Public Class Projekt
             m_Investitionssumme = value
             ' The gross investment passed to the economics project is always the sum of both
             ' amounts. For example, 10000 plus 2500 gives 12500. m_WirtProjekt and its
-            ' Investitionen must already exist, otherwise the assignment throws a
+            ' WirtFinanzierung must already exist, otherwise the assignment throws a
             ' NullReferenceException. CDec throws an OverflowException for NaN, Infinity or a sum
             ' outside the Decimal range.
-            m_WirtProjekt.Investitionen.InvestitionssummeBrutto = CDec(m_Investitionssumme + m_ZusatzInvestitionssumme)
+            m_WirtProjekt.WirtFinanzierung.Investitionskosten.GesamtsummePauschal = CDec(m_Investitionssumme + m_ZusatzInvestitionssumme)
         End Set
     End Property
     Public Property ZusatzInvestitionssumme() As Double
@@ -203,8 +203,8 @@ Partial Public Class Projekt
             m_ZusatzInvestitionssumme = value
             ' This mirrors the Investitionssumme setter, so the gross value is the same whichever
             ' of the two amounts is set last. It has the same precondition that m_WirtProjekt and
-            ' Investitionen are not Nothing.
-            m_WirtProjekt.Investitionen.InvestitionssummeBrutto = CDec(m_Investitionssumme + m_ZusatzInvestitionssumme)
+            ' WirtFinanzierung are not Nothing.
+            m_WirtProjekt.WirtFinanzierung.Investitionskosten.GesamtsummePauschal = CDec(m_Investitionssumme + m_ZusatzInvestitionssumme)
         End Set
     End Property
     Public Property ACAnschlussplan() As Galnelio.ACAnschlussPlan.ACAnschlussPlan

@@ -102,6 +102,15 @@ Public Class WirtschaftlichkeitTest
         Dim l_Datei As String = System.IO.Path.Combine(l_Ordner, "Datenbank_Kreditkonditionen.dat")
         Dim l_Ratenkredit As New Kreditkondition("KfW 270", 96D, Typ.Tilgungsart.Rate, Typ.Tilgungsfrequenz.Vierteljaehrlich, True, 0.5D, "mit Zinssteigerung",
                                                  New List(Of Variante) From {New Variante("5 Jahre", 5, 1, 5, 2.5D), New Variante("20 Jahre", 20, 3, 10, 4.1D)})
+        ' die Angaben, die nur der Editor setzt
+        l_Ratenkredit.Bindungsdauer = 10
+        l_Ratenkredit.TilgungstabelleAnzeigen = True
+        l_Ratenkredit.TilgungsfreieMonate = 6
+        l_Ratenkredit.TilgungsfreiePeriode = True
+        l_Ratenkredit.VariantenListe(1).Beschreibung = "Festzins"
+        l_Ratenkredit.VariantenListe(1).Darlehenssumme = 50000D
+        l_Ratenkredit.VariantenListe(1).Sondertilgung1 = 5000D
+        l_Ratenkredit.VariantenListe(1).Sondertilgung2 = 2500.5D
         Dim l_Liste As New List(Of Kreditkondition) From {annuitaetendarlehen(), l_Ratenkredit}
         Dim l_Serializer As New Galnelio.Serialisation
 
@@ -120,6 +129,15 @@ Public Class WirtschaftlichkeitTest
         Assert.Equal(0.5D, l_Gelesen(1).ZinssteigerungsRate)
         Assert.Equal(2, l_Gelesen(1).VariantenListe.Count)
         Assert.Equal(4.1D, l_Gelesen(1).VariantenListe(1).Nominalzins)
+        Assert.Equal(10, l_Gelesen(1).Bindungsdauer)
+        Assert.True(l_Gelesen(1).TilgungstabelleAnzeigen)
+        Assert.Equal(6, l_Gelesen(1).TilgungsfreieMonate)
+        Assert.True(l_Gelesen(1).TilgungsfreiePeriode)
+        Assert.False(l_Gelesen(0).TilgungsfreiePeriode)
+        Assert.Equal("Festzins", l_Gelesen(1).VariantenListe(1).Beschreibung)
+        Assert.Equal(50000D, l_Gelesen(1).VariantenListe(1).Darlehenssumme)
+        Assert.Equal(5000D, l_Gelesen(1).VariantenListe(1).Sondertilgung1)
+        Assert.Equal(2500.5D, l_Gelesen(1).VariantenListe(1).Sondertilgung2)
     End Sub
 
 End Class

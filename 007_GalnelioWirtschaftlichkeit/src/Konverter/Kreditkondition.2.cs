@@ -16,6 +16,10 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             : this(p_Kreditkondition.Bezeichnung, p_Kreditkondition.Auszahlungskurs, p_Kreditkondition.Tilgungsart, p_Kreditkondition.Tilgungsfrequenz,
                    p_Kreditkondition.Zinssteigerung, p_Kreditkondition.ZinssteigerungsRate, p_Kreditkondition.Beschreibung, null)
         {
+            Bindungsdauer = p_Kreditkondition.Bindungsdauer;
+            TilgungstabelleAnzeigen = p_Kreditkondition.TilgungstabelleAnzeigen;
+            TilgungsfreieMonate = p_Kreditkondition.TilgungsfreieMonate;
+            TilgungsfreiePeriode = p_Kreditkondition.TilgungsfreiePeriode;
             if (p_Kreditkondition.VariantenListe != null)
             {
                 VariantenListe = new List<Variante>();
@@ -25,5 +29,17 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                 }
             }
         }
+
+        /// <summary>Zinsbindungsdauer in Jahren, wie sie der Kreditkonditionen-Editor einstellt</summary>
+        public int Bindungsdauer { get; set; }
+
+        /// <summary>den Tilgungsplan der Kondition anzeigen</summary>
+        public bool TilgungstabelleAnzeigen { get; set; }
+
+        /// <summary>Monate ohne Tilgung zu Beginn</summary>
+        public int TilgungsfreieMonate { get; set; }
+
+        /// <summary>die Kondition hat eine tilgungsfreie Anlaufzeit</summary>
+        public bool TilgungsfreiePeriode { get; set; }
     }
 }

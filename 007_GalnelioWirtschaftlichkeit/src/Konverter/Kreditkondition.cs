@@ -123,6 +123,22 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 					Beschreibung = (string)p_reader.ReadElementString();
 					break;
 
+				case "Bindungsdauer":
+					Bindungsdauer = XML.ToInt32((string)p_reader.ReadElementString());
+					break;
+
+				case "TilgungstabelleAnzeigen":
+					TilgungstabelleAnzeigen = XML.ToBoolean((string)p_reader.ReadElementString());
+					break;
+
+				case "TilgungsfreieMonate":
+					TilgungsfreieMonate = XML.ToInt32((string)p_reader.ReadElementString());
+					break;
+
+				case "TilgungsfreiePeriode":
+					TilgungsfreiePeriode = XML.ToBoolean((string)p_reader.ReadElementString());
+					break;
+
 				case "Variante":
 					if (this.VariantenListe == null)
 					{
@@ -168,6 +184,10 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 			// A null Beschreibung is written as an empty element, so after a round trip it comes
 			// back as an empty string, not null.
 			writer.WriteElementString("Beschreibung", ((string.IsNullOrEmpty(Beschreibung)) ? string.Empty : Beschreibung));
+			writer.WriteElementString("Bindungsdauer", System.Xml.XmlConvert.ToString(Bindungsdauer));
+			writer.WriteElementString("TilgungstabelleAnzeigen", System.Xml.XmlConvert.ToString(TilgungstabelleAnzeigen));
+			writer.WriteElementString("TilgungsfreieMonate", System.Xml.XmlConvert.ToString(TilgungsfreieMonate));
+			writer.WriteElementString("TilgungsfreiePeriode", System.Xml.XmlConvert.ToString(TilgungsfreiePeriode));
 			if (this.VariantenListe != null)
 			{
 				// Variants are written in list order, one element each. Reading them appends them
