@@ -125,6 +125,8 @@ Public Class WirtschaftlichkeitTest
         Assert.Equal(96D, l_Gelesen(1).Auszahlungskurs)
         Assert.Equal(Typ.Tilgungsart.Rate, l_Gelesen(1).Tilgungsart)
         Assert.Equal(Typ.Tilgungsfrequenz.Vierteljaehrlich, l_Gelesen(1).Tilgungsfrequenz)
+        ' der Editor wählt die Frequenz über die Jahre je Zahlung: 3 Monate / 12 = 0,25
+        Assert.Equal(0.25, CDbl(l_Gelesen(1).Tilgungsfrequenz) / 12)
         Assert.True(l_Gelesen(1).Zinssteigerung)
         Assert.Equal(0.5D, l_Gelesen(1).ZinssteigerungsRate)
         Assert.Equal(2, l_Gelesen(1).VariantenListe.Count)

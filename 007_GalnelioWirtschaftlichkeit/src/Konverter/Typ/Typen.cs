@@ -60,6 +60,12 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter.Typ
         /// <summary>Monate zwischen zwei Zahlungen</summary>
         public int MonateBisNaechsteZahlung { get; private set; }
 
+        /// <summary>die Frequenz als Zahl: Monate zwischen zwei Zahlungen (1, 3, 6 oder 12)</summary>
+        public static explicit operator double(Tilgungsfrequenz p_Wert)
+        {
+            return p_Wert.MonateBisNaechsteZahlung;
+        }
+
         protected override IEnumerable<Tilgungsfrequenz> Werte
         {
             get { return new[] { Monatlich, Vierteljaehrlich, Halbjaehrlich, Jaehrlich }; }
