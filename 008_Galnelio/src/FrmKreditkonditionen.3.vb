@@ -208,10 +208,10 @@ Partial Public Class FrmKreditkonditionen
 
                 Dim neueVariante As New Variante
 
-                neueVariante.Bezeichnung = DirectCast(m_VariantenControls(i)(0), Galnelio.Controls.TextBox).Text
-                neueVariante.Zinssatz = ParseNumber(DirectCast(m_VariantenControls(i)(2), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
+                neueVariante.Name = DirectCast(m_VariantenControls(i)(0), Galnelio.Controls.TextBox).Text
+                neueVariante.Nominalzins = ParseNumber(DirectCast(m_VariantenControls(i)(2), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
                 neueVariante.Auszahlung = ParseNumber(DirectCast(m_VariantenControls(i)(4), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
-                neueVariante.Darlehensbetrag = ParseNumber(DirectCast(m_VariantenControls(i)(6), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
+                neueVariante.Darlehenssumme = ParseNumber(DirectCast(m_VariantenControls(i)(6), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
                 neueVariante.Laufzeit = DirectCast(m_VariantenControls(i)(7), NumericUpDown).Value
 
                 'neuenKredit eintragen

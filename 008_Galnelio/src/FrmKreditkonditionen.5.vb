@@ -205,10 +205,10 @@ Partial Public Class FrmKreditkonditionen
         m_Varianten.Add(lVariante)
 
         ' The new fields are filled from the new variant's initial values rather than left empty.
-        lTB0.Text = lVariante.Beschreibung
+        lTB0.Text = lVariante.Name
         lTextBox0.ValueText = CStr(lVariante.Darlehenssumme)
-        lTextBox1.ValueText = CStr(lVariante.Sondertilgung1)
-        lTextBox2.ValueText = CStr(lVariante.Sondertilgung2)
+        lTextBox1.ValueText = CStr(lVariante.Auszahlung)
+        lTextBox2.ValueText = CStr(lVariante.Nominalzins)
         nudLaufzeit.Value = lVariante.Laufzeit
 
         ' The variant is also added to the selected condition's VariantenListe. Switching the

@@ -107,10 +107,8 @@ Public Class WirtschaftlichkeitTest
         l_Ratenkredit.TilgungstabelleAnzeigen = True
         l_Ratenkredit.TilgungsfreieMonate = 6
         l_Ratenkredit.TilgungsfreiePeriode = True
-        l_Ratenkredit.VariantenListe(1).Beschreibung = "Festzins"
+        l_Ratenkredit.VariantenListe(1).Auszahlung = 98.5D
         l_Ratenkredit.VariantenListe(1).Darlehenssumme = 50000D
-        l_Ratenkredit.VariantenListe(1).Sondertilgung1 = 5000D
-        l_Ratenkredit.VariantenListe(1).Sondertilgung2 = 2500.5D
         Dim l_Liste As New List(Of Kreditkondition) From {annuitaetendarlehen(), l_Ratenkredit}
         Dim l_Serializer As New Galnelio.Serialisation
 
@@ -136,10 +134,9 @@ Public Class WirtschaftlichkeitTest
         Assert.Equal(6, l_Gelesen(1).TilgungsfreieMonate)
         Assert.True(l_Gelesen(1).TilgungsfreiePeriode)
         Assert.False(l_Gelesen(0).TilgungsfreiePeriode)
-        Assert.Equal("Festzins", l_Gelesen(1).VariantenListe(1).Beschreibung)
+        Assert.Equal("20 Jahre", l_Gelesen(1).VariantenListe(1).Name)
+        Assert.Equal(98.5D, l_Gelesen(1).VariantenListe(1).Auszahlung)
         Assert.Equal(50000D, l_Gelesen(1).VariantenListe(1).Darlehenssumme)
-        Assert.Equal(5000D, l_Gelesen(1).VariantenListe(1).Sondertilgung1)
-        Assert.Equal(2500.5D, l_Gelesen(1).VariantenListe(1).Sondertilgung2)
     End Sub
 
 End Class

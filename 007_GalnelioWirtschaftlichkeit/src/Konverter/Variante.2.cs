@@ -7,16 +7,10 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         {
         }
 
-        /// <summary>Beschreibung der Variante, wie sie der Kreditkonditionen-Editor zeigt</summary>
-        public string Beschreibung { get; set; }
+        /// <summary>Auszahlung der Variante, wie sie der Kreditkonditionen-Editor einträgt</summary>
+        public decimal Auszahlung { get; set; }
 
         /// <summary>Darlehenssumme der Variante</summary>
         public decimal Darlehenssumme { get; set; }
-
-        /// <summary>erste Sondertilgung</summary>
-        public decimal Sondertilgung1 { get; set; }
-
-        /// <summary>zweite Sondertilgung</summary>
-        public decimal Sondertilgung2 { get; set; }
     }
 }

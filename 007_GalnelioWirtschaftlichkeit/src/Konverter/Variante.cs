@@ -35,10 +35,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       this.Nominalzins = p_Variante.Nominalzins;
       this.Laufzeit = p_Variante.Laufzeit;
       this.Anlaufjahre = p_Variante.Anlaufjahre;
-      this.Beschreibung = p_Variante.Beschreibung;
+      this.Auszahlung = p_Variante.Auszahlung;
       this.Darlehenssumme = p_Variante.Darlehenssumme;
-      this.Sondertilgung1 = p_Variante.Sondertilgung1;
-      this.Sondertilgung2 = p_Variante.Sondertilgung2;
     }
 
     public Variante(string p_Name, int p_Laufzeit, int p_Anlaufjahre, int p_Zinsbindungsfrist, decimal p_Nominalzins)
@@ -119,17 +117,11 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         case "Nominalzins":
           this.Nominalzins = Helper.XML.ToDecimal(reader.ReadElementString());
           break;
-        case "Beschreibung":
-          this.Beschreibung = (string)reader.ReadElementString();
+        case "Auszahlung":
+          this.Auszahlung = Helper.XML.ToDecimal(reader.ReadElementString());
           break;
         case "Darlehenssumme":
           this.Darlehenssumme = Helper.XML.ToDecimal(reader.ReadElementString());
-          break;
-        case "Sondertilgung1":
-          this.Sondertilgung1 = Helper.XML.ToDecimal(reader.ReadElementString());
-          break;
-        case "Sondertilgung2":
-          this.Sondertilgung2 = Helper.XML.ToDecimal(reader.ReadElementString());
           break;
         default:
           return false;
@@ -149,10 +141,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       // XmlConvert writes culture-invariant text, so a rate of 3.5 is stored as "3.5" regardless
       // of the UI language.
       writer.WriteElementString("Nominalzins", XmlConvert.ToString(Nominalzins));
-      writer.WriteElementString("Beschreibung", this.Beschreibung ?? string.Empty);
+      writer.WriteElementString("Auszahlung", XmlConvert.ToString(Auszahlung));
       writer.WriteElementString("Darlehenssumme", XmlConvert.ToString(Darlehenssumme));
-      writer.WriteElementString("Sondertilgung1", XmlConvert.ToString(Sondertilgung1));
-      writer.WriteElementString("Sondertilgung2", XmlConvert.ToString(Sondertilgung2));
     }
     #endregion
     #region Equals
