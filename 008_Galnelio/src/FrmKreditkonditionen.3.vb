@@ -27,6 +27,8 @@ Partial Public Class FrmKreditkonditionen
         'eventHandler stilllegen
         m_ByInit = True
 
+        If m_listeKonditionen Is Nothing Then LadeKreditKonditionen()
+
         ' Adding a condition ensures the list is never empty when it is indexed below.
         If m_listeKonditionen.Count <= 0 Then
             'neue Kreditkondition anhängen

@@ -33,7 +33,7 @@ Partial Public Class FrmKreditkonditionen
             Next
 
             'Prüfen ob die Variante gelöscht werden darf
-            If Me.VarianteWirdVerwendet(CurrentVariante) Then
+            If Me.IstVarianteBenutzt(CurrentVariante) Then
                 Me.DisplayHelp(My.Resources.FehlermeldungenWirtschaftlichkeit.FrmWirtschaftlichkeit_017)
                 Exit Sub
             End If
@@ -71,15 +71,15 @@ Partial Public Class FrmKreditkonditionen
 
     Private Sub buOk_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Invalid input saves nothing and keeps the dialog open.
-        If Me.CheckData Then
-            Call UpdateElement()
+        If Me.CheckKonditionen Then
+            Call SaveKreditKonditionen()
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         End If
     End Sub
 
     Private Sub buUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If CheckData() Then Call UpdateElement()
+        If CheckKonditionen() Then Call SaveKreditKonditionen()
     End Sub
 
 End Class

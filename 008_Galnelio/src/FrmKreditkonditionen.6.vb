@@ -166,6 +166,14 @@ Partial Public Class FrmKreditkonditionen
         ModPVscout.g_SerializerDatenbanken.startSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModMain.PfadDatenbanken, "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer, "Kreditkonditionen")
     End Sub
 
+    ''' <summary>
+    ''' Liest die Liste, die SpeichereKreditKonditionen schreibt; ohne Datei bleibt sie leer.
+    ''' </summary>
+    Private Sub LadeKreditKonditionen()
+        m_listeKonditionen = New List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition)
+        ModPVscout.g_SerializerDatenbanken.startDeSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModMain.PfadDatenbanken, "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer)
+    End Sub
+
     Private Sub buFrmBaseClose_Click(sender As Object, e As EventArgs)
     End Sub
 
