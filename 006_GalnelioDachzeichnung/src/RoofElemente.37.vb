@@ -110,7 +110,7 @@ Partial Public Class RoofElemente
         Dim lt_DachZeichnung As New Galnelio.Dachzeichnung.Data.Dachzeichnung()
         ' The undo snapshot is taken before anything is removed, so the saved step holds the
         ' state prior to deletion.
-        lt_DachZeichnung = CType(GetDatenDachzeichnung(lt_DachZeichnung, True, False), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+        lt_DachZeichnung = CType(toDatenDachzeichnung(lt_DachZeichnung, True, False), Galnelio.Dachzeichnung.Data.Dachzeichnung)
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_LOESCHEN, lt_DachZeichnung)
 
         RaiseEvent WaitingStatusChanged(True)
@@ -270,7 +270,7 @@ Partial Public Class RoofElemente
         ' current module ID recorded. Calls with a later begin skip modules before that index.
         If begin = 0 Then
             'Scrollposition der Zeichenfläche merken
-            Me.DachDaten.ScrollPositionen(parentRoof.ZeichnungsPanel.Name) = New Point(-parentRoof.ZeichnungsPanel.AutoScrollPosition.X, -parentRoof.ZeichnungsPanel.AutoScrollPosition.Y)
+            Me.DachDaten.ScrollPositionen(parentRoof.RoofFrame.Name) = New Point(-parentRoof.RoofFrame.AutoScrollPosition.X, -parentRoof.RoofFrame.AutoScrollPosition.Y)
 
             lastSelectedID = Me.ModulID
         End If

@@ -18,7 +18,7 @@ Partial Public Class RoofElemente
         For j = 0 To m_ListeStoerObjekte.Count - 1
             If m_ListeStoerObjekte(j).IsSelected Then
                 SetDisturbObjectSelected(m_ListeStoerObjekte(j), False)
-                RaiseEvent eventSelectedStoerobjectChanged(Me, EventArgs.Empty, ListeStoerObjekte(j), False)
+                RaiseEvent eventSelectedStoerobjectChanged(Me, EventArgs.Empty, ListeStoerObjekte(j).ID, False)
                 noneSelected = True
             End If
         Next
@@ -51,7 +51,7 @@ Partial Public Class RoofElemente
         Dim dy_cm As Single
         Dim scaleFactor As Single
 
-        If Me.IsLocked Then
+        If Me.gesperrt Then
             Return
         End If
 

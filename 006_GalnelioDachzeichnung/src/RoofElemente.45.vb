@@ -16,7 +16,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
         Dim positionOnRoofXY As PointF
 
         ' A locked drawing ignores the move request completely.
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
 
@@ -200,7 +200,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 Dim stromeching As New Data.Dachzeichnung
 
                 'Speicherung einfügen
-                stromeching = CType(Me.getDachDaten(stromeching, True, False), Data.Dachzeichnung)
+                stromeching = CType(Me.toDatenDachzeichnung(stromeching, True, False), Data.Dachzeichnung)
 
                 ' If the add is refused, the method returns False and no work step is recorded.
                 If Me.AddPVDisturbObject(Me.createDachobjektForPasting(p_position, p_pvObject), False) = False Then
@@ -231,7 +231,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
             Dim stromeching As New Data.Dachzeichnung
 
             'Speicherung einfügen
-            stromeching = CType(Me.getDachDaten(stromeching, True, False), Data.Dachzeichnung)
+            stromeching = CType(Me.toDatenDachzeichnung(stromeching, True, False), Data.Dachzeichnung)
 
             If Me.AddPVDisturbObject(Me.createDachobjektForPasting(p_position, Nothing), False) = False Then
                 Return False
@@ -259,7 +259,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 Me.CopyDachobjekt(obj)
                 Me.removeDisturbObjekt(obj.Ki)
                 'Hinzugefügte Module aus dem Dach entfernen
-                Me.removeModul(obj.ID)
+                Me.DeleteModul(obj.ID)
 
                 ' Clearing the module list marks the roof object as the clipboard content.
                 m_listSelektiertePVModuleDieKopiertWerdenSollen = Nothing

@@ -15,6 +15,8 @@ Namespace Galnelio.Interface.Gestellsystem
         ReadOnly Property EndklemmAbstand_m As Decimal
         ReadOnly Property HakenProQm As Decimal
         ReadOnly Property Aufstaenderungswinkel_Grad As Decimal
+        ReadOnly Property NeigungWinkel_Grad As Integer
+        ReadOnly Property GesamtHoehe_mm As Double
         ReadOnly Property Befestigungsmittelabmessung_m As SizeF
         ReadOnly Property HochkantmontageMoeglich(ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean
         ReadOnly Property QuermontageMoeglich(ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean

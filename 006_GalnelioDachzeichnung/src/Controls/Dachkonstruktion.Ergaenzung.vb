@@ -1,0 +1,118 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Dachkonstruktion
+
+        ''' <summary>Upper corner of the element in cm (where the data's corners start from).</summary>
+        Public Property EckpunktOben As PointF
+
+        ''' <summary>The element's size in cm (Size_cm under the name the drawing uses).</summary>
+        Public Property Size As SizeF
+            Get
+                Return Me.Size_cm
+            End Get
+            Set(ByVal value As SizeF)
+                Me.Size_cm = value
+            End Set
+        End Property
+
+        Public Property mHeight_mm As Single
+
+        Public Property mWidth_mm As Single
+
+        Public Property parentRoof As UserRoofComplete
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' A rafter, batten or sheet drawn on p_Parent at p_Position_cm with the size p_Size_cm; p_Massstab
+        ''' is the drawing scale it is laid out with.
+        ''' </summary>
+        Public Sub New(ByVal p_ID As Integer, ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, _
+                       ByVal p_Size_cm As SizeF, Optional ByVal p_Art As Object = Nothing)
+            MyBase.New()
+            Me.ID = p_ID
+            Me.parentRoofElemente = p_Parent
+            m_Position_cm = p_Position_cm
+            m_DachkonstruktionsSize_cm = p_Size_cm
+            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
+            Me.Size_cm = p_Size_cm
+            If TypeOf p_Art Is Galnelio.Typ.Dachkonstruktion Then m_ArtDerDachkonstruktion = DirectCast(p_Art, Galnelio.Typ.Dachkonstruktion)
+        End Sub
+
+    Public Property GetRealPosition As System.Drawing.Point()
+
+    Public Shared Property SPARRENDACH As Global.Galnelio.Typ.Dachkonstruktion
+
+    Public Shared Property PFETTENDACH As Global.Galnelio.Typ.Dachkonstruktion
+
+    Public Sub initEntsprechendKontextMenü()
+        Me.buildContextMenu()
+    End Sub
+
+    Public Property GetSizeFinDrawing As System.Drawing.SizeF
+
+    Public Sub SetSizeFinDrawing(ByVal p1 As System.Drawing.SizeF)
+    End Sub
+
+    Public Property Achse_cm As Integer
+
+    Public Property AusrichtungVertikal As Boolean
+
+    Public Property IsSelected As Boolean
+
+    Public Property VertikaleDkAusrichtung As Boolean
+
+    Public Sub DachkonstruktionZeichnen()
+    End Sub
+
+    Public Property Oben_cm As Object
+
+    Public Property Location_cm As Object
+
+    Public Property Nummer As Integer
+
+    Public Property GetAuskragungVorne_m As Single
+
+    Public Property GetAuskragungLinks_cm As Single
+
+    Public Sub ReCreateGraphicsPath_inPixel_zurAenderungDerTitelzeileRelativZumVaterelement()
+    End Sub
+
+    Public Sub updateLocation(ByVal p1 As Boolean)
+    End Sub
+
+    Public Property getObererSchnittPunkt_cm As Single
+
+    Public Property getRechterSchnittPunkt_cm As Single
+
+    Public Property getLinkerSchnittPunkt_cm As Single
+
+    Public Property getUntererSchnittPunkt_cm As Integer
+
+    Public Property Nr As Integer
+
+    Public Property Sichtbar As Boolean
+
+    Public Sub Berechnen()
+    End Sub
+
+    Public Property Left_mm As Single
+
+    Public Property Right_mm As Single
+
+    Public Property Image As System.Drawing.Image
+
+    Public Property Groesse As System.Drawing.SizeF
+
+    Public Property isPfette As Boolean
+
+    Public Property Bearbeitbar As Boolean
+
+
+End Class
+
+End Namespace
