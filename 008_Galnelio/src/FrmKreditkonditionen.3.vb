@@ -27,6 +27,8 @@ Partial Public Class FrmKreditkonditionen
         'eventHandler stilllegen
         m_ByInit = True
 
+        If m_listeKonditionen Is Nothing Then LadeKreditKonditionen()
+
         ' Adding a condition ensures the list is never empty when it is indexed below.
         If m_listeKonditionen.Count <= 0 Then
             'neue Kreditkondition anhängen
@@ -208,10 +210,10 @@ Partial Public Class FrmKreditkonditionen
 
                 Dim neueVariante As New Variante
 
-                neueVariante.Bezeichnung = DirectCast(m_VariantenControls(i)(0), Galnelio.Controls.TextBox).Text
-                neueVariante.Zinssatz = ParseNumber(DirectCast(m_VariantenControls(i)(2), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
+                neueVariante.Name = DirectCast(m_VariantenControls(i)(0), Galnelio.Controls.TextBox).Text
+                neueVariante.Nominalzins = ParseNumber(DirectCast(m_VariantenControls(i)(2), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
                 neueVariante.Auszahlung = ParseNumber(DirectCast(m_VariantenControls(i)(4), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
-                neueVariante.Darlehensbetrag = ParseNumber(DirectCast(m_VariantenControls(i)(6), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
+                neueVariante.Darlehenssumme = ParseNumber(DirectCast(m_VariantenControls(i)(6), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text)
                 neueVariante.Laufzeit = DirectCast(m_VariantenControls(i)(7), NumericUpDown).Value
 
                 'neuenKredit eintragen
