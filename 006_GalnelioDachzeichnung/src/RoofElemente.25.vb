@@ -22,12 +22,12 @@ Partial Public Class RoofElemente
         Dim m_MarkRechteck As RectangleF
         Dim keyCode As IntPtr
 
-        Select Case GetModus()
+        Select Case DachModus
             Case enumDachModus.ModulEbene
                 If Not m_ModulUnterMaus Is Nothing Then
-                    m_ModulUnterMaus.MouseUp(e)
+                    m_ModulUnterMaus.RaiseMouseUp(e)
                 ElseIf Not m_DachobjektUnterMaus Is Nothing Then
-                    m_DachobjektUnterMaus.MouseUp(e)
+                    m_DachobjektUnterMaus.RaiseMouseUp(e)
                 Else
                     m_MarkRechteck = GetMarkRectangle()
                     If Not m_MarkRechteck.IsEmpty Then
@@ -50,23 +50,23 @@ Partial Public Class RoofElemente
                 ' editable, so hooks, rails and structures beneath it get no MouseUp.
                 If Not m_DachpunktUnterMaus Is Nothing Then
                     If parentRoof.DachpunkteBearbeitbar Then
-                        m_DachpunktUnterMaus.MouseUp(e)
+                        m_DachpunktUnterMaus.RaiseMouseUp(e)
                     End If
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_DachhakenUnterMaus Is Nothing Then
-                    m_DachhakenUnterMaus.MouseUp(e)
+                    m_DachhakenUnterMaus.RaiseMouseUp(e)
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_SchienenUnterMaus Is Nothing Then
-                    m_SchienenUnterMaus.MouseUp(e)
+                    m_SchienenUnterMaus.RaiseMouseUp(e)
                     Exit Sub 'Keine weitere Aktion zulassen.
                 End If
 
                 If Not m_DachkonstruktionUnterMaus Is Nothing Then
-                    m_DachkonstruktionUnterMaus.MouseUp(e)
+                    m_DachkonstruktionUnterMaus.RaiseMouseUp(e)
                     Exit Sub
                 End If
 
@@ -96,18 +96,18 @@ Partial Public Class RoofElemente
 
                             listWegpunkte = New List(Of PointF)
                             listWegpunkte.Add(WorldpointA)
-                            AddKabel(New Kabel(RoofIndex,
+                            AddKabel(New Kabel(Me.getNextIDKabel(),
                                                listWegpunkte,
                                                Me,
                                                CDec(Width / 2.0F + m_OffsetXTemp_cm),
                                                CDec(Width / 2.0F + GetKabelOffsetPixel()),
-                                               CDec(m_ScaleFactor / parentRoof.GetScale),
+                                               CDec(m_ScaleFactor / parentRoof.ScaleFactor),
                                                enumAnlegeArtDesKabels.Benutzerdefiniert,
                                                enumFormDesKabels.Sonderform))
                             ' The box is linked to the cable just added by reading it back as the
                             ' active cable.
                             listeSelectiereAnschlussDosen(0).SetKabel(GetAktivesKabel().KabelIndex)
-                        ElseIf GetAktivesKabel() Is Nothing AndAlso GetAnzahlSelektierterAnschlussDosen() = 1 Then
+                        ElseIf GetAktivesKabel() Is Nothing AndAlso getAnzahlMakierterAnschlussDosen() = 1 Then
                             AddKabelWegpunkt()
                             Invalidate()
                         ElseIf Not GetAktivesKabel() Is Nothing Then
@@ -121,11 +121,11 @@ Partial Public Class RoofElemente
 
         ' These two modes handle their own marquee above or use none, so the shared selection step
         ' is skipped for them.
-        If GetModus() <> enumDachModus.GestellsystemEbene AndAlso GetModus() <> enumDachModus.StrangverschaltungVekabelungsEbene Then
+        If DachModus <> enumDachModus.GestellsystemEbene AndAlso DachModus <> enumDachModus.StrangverschaltungVekabelungsEbene Then
             m_MarkRechteck = GetMarkRectangle()
             If Not m_MarkRechteck.IsEmpty Then
                 SelectElementsInMarkRectangle()
-                If Not IsSelectionLocked() Then
+                If Not gesperrt Then
                     ' Linke Strg-Taste gedrückt?
                     keyCode = New IntPtr(162)
                     ' GetAsyncKeyState returns non-zero while the key is held.
@@ -155,7 +155,7 @@ Partial Public Class RoofElemente
         ' with a False.
         RaiseEvent WaitingStatusChanged(True)
 
-        Select Case GetModus()
+        Select Case DachModus
 
             Case enumDachModus.ModulEbene
                 ' Wenn in den Rahmenbedingungen aktiv
@@ -175,7 +175,7 @@ Partial Public Class RoofElemente
 
                 If Not m_ModulUnterMaus Is Nothing Then
                     If Not IsControlKeyPressed() Then
-                        DeselectAllModule()
+                        DeselectAllModul()
                     End If
                     m_ModulUnterMaus.Aktivieren()
 
@@ -261,7 +261,7 @@ Partial Public Class RoofElemente
 
         RaiseEvent WaitingStatusChanged(False)
 
-        parentRoof.PictureBoxDach.Focus()
+        parentRoof.RoofElemente1.pictureBoxRoof.Focus()
 
     End Sub
 
@@ -291,7 +291,7 @@ Partial Public Class RoofElemente
         SpurLayer.LayerGraphics.Clear(SpurLayer.BackColor)
         ' The image is drawn at the negated picture box location, for example a location of
         ' (-120,-40) draws it at (120,40), so that it lines up with the layer origin.
-        ZeichenLayer.LayerGraphics.DrawImage(parentRoof.PictureBoxDach.Image, New Point(-parentRoof.PictureBoxDach.Location.X, -parentRoof.PictureBoxDach.Location.Y))
+        ZeichenLayer.LayerGraphics.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(-parentRoof.RoofElemente1.pictureBoxRoof.Location.X, -parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
         MarkierungsLayer.LayerGraphics.Clear(MarkierungsLayer.BackColor)
     End Sub
 End Class

@@ -50,7 +50,7 @@ Partial Public Class RoofElemente
                         ' afterwards. This way the undo step holds the state before the paste,
                         ' so keep this order.
                         Dim event_dach As Dachzeichnung.Data.Dachzeichnung = New Dachzeichnung.Data.Dachzeichnung()
-                        event_dach = saveDachzeichnung(event_dach, True, False)
+                        event_dach = toDatenDachzeichnung(event_dach, True, False)
 
                         ' The block paste only runs when the selection fills a complete grid,
                         ' e.g. 2 columns × 3 rows = 6 modules. For any other shape nothing is
@@ -59,14 +59,14 @@ Partial Public Class RoofElemente
                         If zeilenanzahl * spaltenanzahl = m_listSelektiertePVModuleDieKopiertWerdenSollen.Count Then
                             ' Integer division by skalierungsgrad turns the mouse position on
                             ' the roof into unscaled roof coordinates.
-                            AddModulAb(m_MousePositionOnRoof.X \ skalierungsgrad, m_MousePositionOnRoof.Y \ skalierungsgrad, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
+                            AddModulAb(m_MousePositionOnRoof.X \ ScaleFactor, m_MousePositionOnRoof.Y \ ScaleFactor, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
                         End If
 
                         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, event_dach)
                     Else
 
                         Dim event_dach2 As Dachzeichnung.Data.Dachzeichnung = New Dachzeichnung.Data.Dachzeichnung()
-                        event_dach2 = saveDachzeichnung(event_dach2, True, False)
+                        event_dach2 = toDatenDachzeichnung(event_dach2, True, False)
 
                         ' Without a selected object rectangle, the modules are placed by
                         ' dimension from the top left rather than at the mouse position.
@@ -112,8 +112,8 @@ Partial Public Class RoofElemente
 
         ' Converts metres to pixels: metres × 100 gives centimetres, then scaled. For example,
         ' 0.5 m with skalierungsgrad 2 gives 100 px.
-        Dim abstandX As Object = p_abstandX_m * 100 * skalierungsgrad
-        Dim abstandY As Object = p_abstandY_m * 100 * skalierungsgrad
+        Dim abstandX As Object = p_abstandX_m * 100 * ScaleFactor
+        Dim abstandY As Object = p_abstandY_m * 100 * ScaleFactor
 
         Try
             If Not m_zwischenablageDachobjekt Is Nothing Then

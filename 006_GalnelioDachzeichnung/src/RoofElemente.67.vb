@@ -11,7 +11,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
         'Event melden der nächsten Arbeitsschritte
         Dim neueDaten As New Galnelio.Dachzeichnung.Data.Dachzeichnung
-        neueDaten = Naechster_NeueDatenErstellen(neueDaten, True, False)
+        neueDaten = toDatenDachzeichnung(neueDaten, True, False)
         ' This is raised before AddModulVoll, so listeners receive the data as it was before the
         ' modules change.
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, neueDaten)
@@ -85,7 +85,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
         Dim offsetSpalteIndex_Hersteller As Decimal
 
         ' A missing start position counts as top left.
-        If p_position Is Nothing Then
+        If p_position = StartPosition.UNBEKANNT Then
             p_position = StartPosition.LINKSOBEN
         End If
 
@@ -156,7 +156,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
         Dim offsetReiheIndex_andres_Schlepp As Decimal
         Dim offsetReiheIndex_Hersteller As Decimal
 
-        If p_position Is Nothing Then
+        If p_position = StartPosition.UNBEKANNT Then
             p_position = StartPosition.LINKSOBEN
         End If
 
@@ -220,9 +220,9 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
     ''' </summary>
     Private Function erzeugeModulAnLocationUndPosition(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_position_LinksOben_mm As Point, ByVal p_HoeheZ_m As Decimal) As Controls.PVModul
 
-        Dim GapX_mm As Decimal = Me.ZoomFaktor
-        Dim GapY_mm As Decimal = Me.ZoomFaktor
-        Dim groesseNormalHochkant_cm As Size = parentRoof.getModulGroesse(p_IstHochkant)
+        Dim GapX_mm As Decimal = Me.ScaleFactor
+        Dim GapY_mm As Decimal = Me.ScaleFactor
+        Dim groesseNormalHochkant_cm As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
         Dim abstand_als_Rueckgabewert As Size
 
         'Event wird ausgelösst und außerhalb des Steuerelementes kann der Wert ermittelt werden

@@ -88,7 +88,7 @@ Partial Public Class RoofElemente
         Dim spalteRechteckInnen As RectangleF
 
         Me.VorbereitenModulplatzierung()
-        If Me.IstGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
         ' These returns happen before the waiting status is raised, so no reset of it is needed.
@@ -96,7 +96,7 @@ Partial Public Class RoofElemente
             Return
         End If
 
-        If p_Position Is Nothing Then
+        If p_Position = StartPosition.UNBEKANNT Then
             p_Position = StartPosition.LINKSOBEN
         End If
 
@@ -104,7 +104,7 @@ Partial Public Class RoofElemente
 
         ' Ist ein Gestellsystem hinterlegt, übernimmt es die Platzierung der Module
         gestellsystemPlatziert = False
-        If parentRoof.SelectActualRoofPolygon.getGestellsystemding() IsNot Nothing Then
+        If parentRoof.DatenZeichnung.Gestellsystem IsNot Nothing Then
             x = New Galnelio.[Interface].Gestellsystem.addModuleParameter
             x.AnzModul = p_AnzModul
             x.DachVoll = p_Voll
@@ -113,7 +113,7 @@ Partial Public Class RoofElemente
             x.Bereich = Me.Bereich
             ' True means the mounting system placed the modules and the built-in grid is skipped.
             ' False falls back to the grid below.
-            gestellsystemPlatziert = CType(parentRoof.SelectActualRoofPolygon.getGestellsystemding(), Galnelio.[Interface].Gestellsystem.IGestellsystem).platziereModule(x, Me)
+            gestellsystemPlatziert = CType(parentRoof.DatenZeichnung.Gestellsystem, Galnelio.[Interface].Gestellsystem.IGestellsystem).platziereModule(x, Me)
         End If
 
         ' Offsets für die Verblechung (Dachrand) ermitteln
@@ -164,11 +164,11 @@ Partial Public Class RoofElemente
             If offsetFlachdach > 0 Then
                 ' Only the height shrinks, so the offset is taken off the lower side. mm are
                 ' converted to cm and then scaled by Massstab.
-                Me.Platzierungsbereich = New RectangleF(Me.Platzierungsbereich.X, Me.Platzierungsbereich.Y, Me.Platzierungsbereich.Width, CSng(Me.Platzierungsbereich.Height - offsetFlachdach / 10 * Me.Massstab))
+                Me.Platzierungsbereich = New RectangleF(Me.Platzierungsbereich.X, Me.Platzierungsbereich.Y, Me.Platzierungsbereich.Width, CSng(Me.Platzierungsbereich.Height - offsetFlachdach / 10 * Me.ScaleFactor))
             End If
 
-            massstabX = Me.Massstab
-            massstabY = Me.Massstab
+            massstabX = Me.ScaleFactor
+            massstabY = Me.ScaleFactor
             ' The area position in cm, minus the temporary offset, is converted to drawing units.
             ' Example: X 120, offset 20, Massstab 2 gives (100) * 10 / 2 = 500.
             anfangX = (Me.Platzierungsbereich.Location.X - m_OffsetXTemp_cm) * 10 / massstabX
@@ -177,13 +177,13 @@ Partial Public Class RoofElemente
             ' Abstand zwischen den Modulen berechnen
             RaiseEvent AbstandZwischenDenPVModulenBerechnen(Me, p_IstHochkant, modulAbstand, p_ModulVertikalAbstand_mm)
 
-            modulGroesse = parentRoof.PVModulSize(p_IstHochkant)
+            modulGroesse = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
             bereichX = 0
             bereichY = 0
             bereichBreite = 0
             bereichHoehe = 0
             ' The column width is taken before the landscape swap below, so it always uses the
-            ' size as returned by PVModulSize.
+            ' size as returned by ModulSizeEffektiv_mm.
             spaltenBreite = CDec(modulGroesse.Width + modulAbstand.Width)
 
             ' The centred case reads Height for the X step when in landscape. Together with this
@@ -311,7 +311,7 @@ Partial Public Class RoofElemente
                     bereichHoehe = CDec(endeY - startY)
             End Select
 
-            If Me.Zoomfaktor > 1 Then
+            If Me.ScaleFactor > 1 Then
                 grossesBild = True
             End If
 
@@ -347,7 +347,7 @@ Partial Public Class RoofElemente
 
             ' This checks against the unswapped module size. If not even one module fits, nothing
             ' is placed and the area is cleared.
-            If parentRoof.PVModulSize(p_IstHochkant).Height > bereichHoehe OrElse parentRoof.PVModulSize(p_IstHochkant).Width > bereichBreite Then
+            If parentRoof.ModulSizeEffektiv_mm(p_IstHochkant).Height > bereichHoehe OrElse parentRoof.ModulSizeEffektiv_mm(p_IstHochkant).Width > bereichBreite Then
                 ' Es passt kein Modul in den Bereich
                 Me.Platzierungsbereich = RectangleF.Empty
             Else
@@ -391,7 +391,7 @@ Partial Public Class RoofElemente
                                             If p_AnzModul = 0 Then
                                                 ' Gewünschte Anzahl erreicht
                                                 Me.Platzierungsbereich = RectangleF.Empty
-                                                Me.Dachteil.Verschattung.Aktualisieren(parentRoof.Zeichnungsgroesse.Width, parentRoof.Zeichnungsgroesse.Height)
+                                                Me.VerschattungAktualisieren(parentRoof.Zeichnungsgroesse)
                                                 Me.AktualisiereModule()
                                                 Me.AktualisiereAnzeige()
                                                 UpdateProjektMonitor12(False, False, True)
@@ -496,7 +496,7 @@ Partial Public Class RoofElemente
         Me.RandUnten_cm = CSng(Me.RandUnten_cm - offsetUnten / 10)
 
         Me.AktualisiereModule()
-        Me.Dachteil.Verschattung.Aktualisieren(parentRoof.Zeichnungsgroesse.Width, parentRoof.Zeichnungsgroesse.Height)
+        Me.VerschattungAktualisieren(parentRoof.Zeichnungsgroesse)
         UpdateProjektMonitor12(False, False, True)
         Me.Geaendert = True
         Me.AktualisiereAnzeige()
