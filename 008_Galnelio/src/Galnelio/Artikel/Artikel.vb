@@ -11,11 +11,11 @@ Namespace Galnelio.Artikel
     ''' </summary>
     <DebuggerDisplay("{Artikelnummer}")>
     Public Class Artikel
-        Implements IXmlSerializable
+        Implements IXmlSerializable, Galnelio.Interface.Artikel.IArtikel
 
-        Public Property Artikelnummer As String = String.Empty
+        Public Property Artikelnummer As String = String.Empty Implements Galnelio.Interface.Artikel.IArtikel.Artikelnummer
         Public Property BestellNummer As String = String.Empty
-        Public Property Hersteller As String = String.Empty
+        Public Property Hersteller As String = String.Empty Implements Galnelio.Interface.Artikel.IArtikel.Hersteller
         Public Property HerstellerID As String = String.Empty
         Public Property HerstellerWeb As String = String.Empty
         Public Property Beschreibung1 As ArtikelText = New ArtikelText()
@@ -28,9 +28,19 @@ Namespace Galnelio.Artikel
         Public Property VersionsNummer As Integer
         Public Property VersionsZusatzNummer As Integer
         Public Property IstEigenerArtikel As Boolean
+        ''' <summary>Ob der Artikel lieferbar ist; nicht verfügbare Artikel lassen die Auswahlen aus, wenn sie die Verfügbarkeit beachten.</summary>
+        Public Property ArtikelIstVerfuegbar As Boolean = True
 
         Public Sub New()
             MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Ein neuer Artikel mit den Artikeldaten (dieser Basis) von p_Artikel.
+        ''' </summary>
+        Public Sub New(ByVal p_Artikel As Artikel)
+            MyBase.New()
+            If p_Artikel IsNot Nothing Then p_Artikel.CopyTo(Me, True)
         End Sub
 
         ''' <summary>
@@ -52,6 +62,7 @@ Namespace Galnelio.Artikel
             VersionsNummer = 0
             VersionsZusatzNummer = 0
             IstEigenerArtikel = False
+            ArtikelIstVerfuegbar = True
         End Sub
 
         ''' <summary>
@@ -96,6 +107,7 @@ Namespace Galnelio.Artikel
             ziel.VersionsNummer = Me.VersionsNummer
             ziel.VersionsZusatzNummer = Me.VersionsZusatzNummer
             ziel.IstEigenerArtikel = Me.IstEigenerArtikel
+            ziel.ArtikelIstVerfuegbar = Me.ArtikelIstVerfuegbar
         End Sub
 
 #End Region
@@ -117,6 +129,18 @@ Namespace Galnelio.Artikel
         Public Overrides Function GetHashCode() As Integer
             Return If(Artikelnummer, String.Empty).GetHashCode() Xor If(Hersteller, String.Empty).GetHashCode()
         End Function
+
+        ''' <summary>
+        ''' Vergleicht wie Equals; zweimal Nothing ist gleich.
+        ''' </summary>
+        Public Shared Operator =(ByVal p_objA As Artikel, ByVal p_objB As Artikel) As Boolean
+            If p_objA Is Nothing Then Return p_objB Is Nothing
+            Return p_objA.Equals(p_objB)
+        End Operator
+
+        Public Shared Operator <>(ByVal p_objA As Artikel, ByVal p_objB As Artikel) As Boolean
+            Return Not (p_objA = p_objB)
+        End Operator
 
 #End Region
 
@@ -185,6 +209,8 @@ Namespace Galnelio.Artikel
                     VersionsZusatzNummer = XmlConvert.ToInt32(p_reader.ReadElementString())
                 Case "IstEigenerArtikel"
                     IstEigenerArtikel = XmlConvert.ToBoolean(p_reader.ReadElementString())
+                Case "ArtikelIstVerfuegbar"
+                    ArtikelIstVerfuegbar = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case Else
                     Return False
             End Select
@@ -224,6 +250,7 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("VersionsNummer", XmlConvert.ToString(VersionsNummer))
             p_writer.WriteElementString("VersionsZusatzNummer", XmlConvert.ToString(VersionsZusatzNummer))
             p_writer.WriteElementString("IstEigenerArtikel", XmlConvert.ToString(IstEigenerArtikel))
+            p_writer.WriteElementString("ArtikelIstVerfuegbar", XmlConvert.ToString(ArtikelIstVerfuegbar))
         End Sub
 
 #End Region
