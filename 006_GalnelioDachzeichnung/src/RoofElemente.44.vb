@@ -64,8 +64,8 @@ Partial Public Class RoofElemente
             ' This temporary control is built from the source only to be moved to the target.
             ' The object returned is a second control built from its cloned data.
             disturObjectNewControl = New Dachobjekt(Me, disturObjectNew.getDisturObjekt(False),
-                                                    ScaleFactor_cm_Pixel,
-                                                    ScaleFactor_cm_Pixel,
+                                                    ScaleFactor,
+                                                    ScaleFactor,
                                                     Me.Width / 2.0F + m_OffsetXTemp_cm,
                                                     Me.Width / 2.0F + m_OffsetYTemp_cm, disturObjectNew.getRelativeFormOriginCenterX, _
                                                                                         disturObjectNew.getRelativeFormOriginCenterY)
@@ -83,10 +83,10 @@ Partial Public Class RoofElemente
             horPositionDisturObjekt = p_position.X - disturObjectNewControl.LocationRelativeToFormOriginInUnit.X
 
             'ScaleFactor_cm_Pixel into account
-            horPositionDisturObjekt = horPositionDisturObjekt / ScaleFactor_cm_Pixel
+            horPositionDisturObjekt = horPositionDisturObjekt / ScaleFactor
 
             verPositionDisturObjekt = p_position.Y - disturObjectNewControl.LocationRelativeToFormOriginInUnit.Y
-            verPositionDisturObjekt = verPositionDisturObjekt / ScaleFactor_cm_Pixel
+            verPositionDisturObjekt = verPositionDisturObjekt / ScaleFactor
 
             disturObjectNewControl.moveRelative(horPositionDisturObjekt, verPositionDisturObjekt)
 
@@ -105,8 +105,8 @@ Partial Public Class RoofElemente
             disturObjectData.Position = New PointF(disturObjectNewControl.PositionInCm.X / 100, disturObjectNewControl.PositionInCm.Y / 100)
 
             disturObjectNew = New Dachobjekt(Me, disturObjectData,
-                                             ScaleFactor_cm_Pixel,
-                                             ScaleFactor_cm_Pixel,
+                                             ScaleFactor,
+                                             ScaleFactor,
                                              Me.Width / 2.0F + m_OffsetXTemp_cm,
                                              Me.Width / 2.0F + m_OffsetYTemp_cm,
                                              disturObjectData.Position.X * 100,
@@ -196,7 +196,7 @@ Partial Public Class RoofElemente
         ' Modules take priority. If any exist, only they are selected and the method returns,
         ' and obstacles are selected only when there are no modules. In paste mode the
         ' selection is cleared and nothing is selected.
-        resetAllSelectedModules()
+        DeselectAllSelectedModule()
 
         If getCheckPasteModeOnly Then
             Exit Sub
@@ -290,7 +290,7 @@ Partial Public Class RoofElemente
         ' Unlike selectiereAlleElementeModuleOderStoerobjekte, this ignores paste mode and
         ' selects modules and obstacles together. It raises one event for each group that is
         ' not empty.
-        resetAllSelectedModules()
+        DeselectAllSelectedModule()
 
         ' Wenn keine Module eingezeichnet sind, braucht das Modul nicht auszuführen und kehrt sofort zurück.
         If Not m_ListePVModule Is Nothing Then

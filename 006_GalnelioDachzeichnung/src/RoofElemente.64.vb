@@ -29,10 +29,10 @@ Partial Public Class RoofElemente
 			End If
 
 			If Me.Dach_Modus = enumDachModus.GestellsystemEbene Then
-				If Me.SelectedRoofPoint >= 0 Then
+				If Me.m_SelectedRoofpointID >= 0 Then
 					Try
 						' Zentimeter umrechnen in Pixel
-						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.SelectedRoofPoint).X + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse), Me.SelectedRoofPoints(Me.SelectedRoofPoint).Y), True)
+						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).X + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse), Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).Y), True)
 					Catch ex As Exception
 						MessageBox.Show("DebugLog : " & ex.Message & " - Stacktrace: " & ex.StackTrace)
 					End Try
@@ -56,7 +56,7 @@ Partial Public Class RoofElemente
 									   ByVal p_wieWeitSollVerschobenWerden_PointF As PointF)
 		Dim bisWohinR As New Data.Dachzeichnung
 		' The snapshot is taken before any shift so the undo data holds the state before the move.
-		bisWohinR = Me.RedoMe(bisWohinR, True, False)
+		bisWohinR = Me.toDatenDachzeichnung(bisWohinR, True, False)
 
 		Select Case p_HotKeyID
 
@@ -89,7 +89,7 @@ Partial Public Class RoofElemente
 	Private Sub verschiebeSelektionEinfach_cm(ByVal p_HotKeyID As String,
 									   ByVal p_wieWeitSollVerschobenWerden As Single)
 		Dim bisWohinR As New Data.Dachzeichnung
-		bisWohinR = Me.RedoMe(bisWohinR, True, False)
+		bisWohinR = Me.toDatenDachzeichnung(bisWohinR, True, False)
 		Select Case p_HotKeyID
 			Case String.Format("{0}ft", "l")
 				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden, True, bisWohinR)
@@ -126,10 +126,10 @@ Partial Public Class RoofElemente
 			End If
 
 			If Me.Dach_Modus = enumDachModus.GestellsystemEbene Then
-				If Me.SelectedRoofPoint >= 0 Then
+				If Me.m_SelectedRoofpointID >= 0 Then
 					Try
 						' Zentimeter umrechnen in Pixel
-						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.SelectedRoofPoint).X, Me.SelectedRoofPoints(Me.SelectedRoofPoint).Y + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse)), True)
+						Me.SelectedRoofpointShift(New Point(Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).X, Me.SelectedRoofPoints(Me.m_SelectedRoofpointID).Y + vorzeichen * p_wieWeitSollVerschobenWerden_cm * (m_ScaleFactor / Me.parentRoof.ObjektGroesse)), True)
 					Catch ex As Exception
 						MessageBox.Show("DebugLog : " & ex.Message & " - Stacktrace: " & ex.StackTrace)
 					End Try

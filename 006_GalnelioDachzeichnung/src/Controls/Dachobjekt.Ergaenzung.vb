@@ -1,0 +1,282 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Dachobjekt
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' A control that stands for the given roof obstacle data (the dormer edges use it for
+        ''' shading).
+        ''' </summary>
+        Public Sub New(ByVal p_Data As Galnelio.Dachzeichnung.Data.Dachobjekt)
+            MyBase.New()
+            m_Data = p_Data
+            If p_Data IsNot Nothing Then
+                Me.ID = p_Data.ID
+                Me.Name = p_Data.Name
+                m_Bild = p_Data.Bild
+                m_BildAnzeigen = p_Data.BildAnzeigen
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' The obstacle drawn on p_roofElemente: its corners (m) become cm, and scaleObject lays
+        ''' them onto the drawing with the given factors and offsets.
+        ''' </summary>
+        Public Sub New(ByVal p_roofElemente As RoofElemente, ByVal p_Data As Galnelio.Dachzeichnung.Data.Dachobjekt, _
+                       ByVal p_factorX As Single, ByVal p_factorY As Single, ByVal p_offsetX As Single, ByVal p_offsetY As Single, _
+                       ByVal p_StartX_cm As Single, ByVal p_StartY_cm As Single)
+            Me.New(p_Data)
+            Me.parentRoofElemente = p_roofElemente
+            m_StartX_cm = p_StartX_cm
+            m_StartY_cm = p_StartY_cm
+            If p_Data IsNot Nothing Then
+                Dim punkte As New List(Of PointF)
+                For Each pt As PointF In p_Data.ListeEckpunkteVonLinksUnten_m
+                    punkte.Add(New PointF(pt.X * 100, pt.Y * 100))
+                Next
+                m_PointsInCM = punkte.ToArray()
+            End If
+            Me.scaleObject(p_factorX, p_factorY, p_offsetX, p_offsetY)
+        End Sub
+
+    Public Property Marking As Boolean
+
+    Public Function GetRealRegion(Optional ByVal p1 As Single = Nothing, Optional ByVal p2 As Single = Nothing) As System.Drawing.Region
+        Return Nothing
+    End Function
+
+    Public Function GetGraphicsPath_mm(ByVal p1 As Single, ByVal p2 As Single, ByVal p3 As Integer) As System.Drawing.Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function ptsDP2(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    ' MIXED
+    Public Function ptsDP(Optional ByVal p1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+    Public Property Punkte As Object
+
+    Public Property PosX_cm As Object
+
+    Public Property GetGPointF As Object
+
+    Public Property PosY_cm As Object
+
+    Public Property Farbe As Object
+
+    Public Property Hoehe As Object
+
+    Public Property Abstand As Object
+
+    Public Property Schattenwurf As Object
+
+    Public Property RegionPx As Object
+
+    Public Function GetRegion(ByVal p1 As Integer, ByVal p2 As Integer) As Object
+        Return Nothing
+    End Function
+
+    Public Property Size As Object
+
+    Public Property intStartLocationX As Object
+
+    Public Property intStartLocationY As Object
+
+    Public Property Winkel As Object
+
+    Public Property Tag As Object
+
+    Public Property OriginalSize As Object
+
+    Public Property OriginalLocation As Object
+
+    Public Property AblationActive As Boolean
+
+    Public Property Bounds As Object
+
+    ''' <summary>The obstacle's data (getData under the name the drawing uses).</summary>
+    Public Function getDisturObjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
+    End Function
+
+    Public Property getRelativeFormOriginCenterX As Single
+
+    Public Property getRelativeFormOriginCenterY As Single
+
+    Public Property WidthInUnit As Object
+
+    Public Property HeightInUnit As Object
+
+    Public Property RotationInDegree As Object
+
+    Public Property ObjectHeightInUnit As Object
+
+    Public Property LocationRelativeToFormOriginInUnit As PointF
+
+    Public Property hatVerschattung As Boolean
+
+    Public Property Verschattung As Object
+
+    Public Sub BringToFront()
+    End Sub
+
+    Public Property Abmessung As Object
+
+    Public Property RealPosition As System.Drawing.PointF
+
+    Public Property OriginX_cm As Single
+
+    Public Property OriginY_cm As Single
+
+    Public Property GroesseF As System.Drawing.SizeF
+
+    Public Property Ki As Object
+
+    Public Property getBoundingRechteckXInRoof As Single
+
+    Public Property getBoundingRechteckYInRoof As Single
+
+
+    ' The obstacle's data under the names the drawing uses (getData).
+
+    Public Function GetDataDachobjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
+    End Function
+
+    Public Function GetItem(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Return Me.getData(p_SelectionUebernehmen)
+    End Function
+
+    Public ReadOnly Property toDatenDachobjekt As Galnelio.Dachzeichnung.Data.Dachobjekt
+        Get
+            Return Me.getData()
+        End Get
+    End Property
+
+
+    ' Selection under the names the drawing uses (Selected).
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property Selektiert As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Property setSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public Function istSelektiert() As Boolean
+        Return Me.Selected
+    End Function
+
+
+    Public Property Bezeichnung As String
+        Get
+            Return Me.Name
+        End Get
+        Set(ByVal value As String)
+            Me.Name = value
+        End Set
+    End Property
+
+
+    ' The kind of obstacle (Typ).
+
+    Public Property DisturbObjektType As enumDisturbObjektType
+        Get
+            Return Me.Typ
+        End Get
+        Set(ByVal value As enumDisturbObjektType)
+            Me.Typ = value
+        End Set
+    End Property
+
+    Public Property ObjektTyp As enumDisturbObjektType
+        Get
+            Return Me.Typ
+        End Get
+        Set(ByVal value As enumDisturbObjektType)
+            Me.Typ = value
+        End Set
+    End Property
+
+
+    ' The obstacle's corners on the drawing and in cm.
+
+    Public ReadOnly Property GetRealPosition As Point()
+        Get
+            Return Me.ObjectPoints
+        End Get
+    End Property
+
+    ''' <summary>The corners on the drawing (the array itself, so callers may move them in place).</summary>
+    Public ReadOnly Property GetPixelVertices As Point()
+        Get
+            Return m_Points
+        End Get
+    End Property
+
+    ''' <summary>The corners in cm (the array itself, so callers may move them in place).</summary>
+    Public ReadOnly Property GetDispTurbObjektVertices As PointF()
+        Get
+            Return m_PointsInCM
+        End Get
+    End Property
+
+    ''' <summary>The corners in cm (as GetDispTurbObjektVertices).</summary>
+    Public ReadOnly Property Eckpunkte As PointF()
+        Get
+            Return m_PointsInCM
+        End Get
+    End Property
+
+
+    ''' <summary>Whether the point (drawing coordinates) lies inside the obstacle.</summary>
+    Public Function ContainsPoint(ByVal p_Punkt As Point) As Boolean
+        Return Me.ObjectRegion IsNot Nothing AndAlso Me.ObjectRegion.IsVisible(p_Punkt)
+    End Function
+
+
+    ''' <summary>Moves the obstacle by the given distance in cm.</summary>
+    Public Sub moveRelative(ByVal p_dx_cm As Single, ByVal p_dy_cm As Single)
+        Me.StartX_cm += p_dx_cm
+        Me.StartY_cm += p_dy_cm
+        Me.Location = New Point(Me.Location.X + CInt(p_dx_cm), Me.Location.Y + CInt(p_dy_cm))
+    End Sub
+
+
+    Public Sub refreshDisplay()
+        Me.updateImage()
+    End Sub
+
+End Class
+
+End Namespace

@@ -1,0 +1,48 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Controls
+
+Partial Class Rail
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_Size_cm As SizeF, _
+                       ByVal p_ModulfeldIDList As Object, ByVal p_Art As Object)
+            MyBase.New()
+            Me.parentRoofElemente = p_Parent
+            m_positionInCM = p_Position_cm
+            m_Size = p_Size_cm
+            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
+            Me.Size_cm = p_Size_cm
+            If TypeOf p_Art Is enumArtDerSchiene Then m_ArtDerSchiene = DirectCast(p_Art, enumArtDerSchiene)
+        End Sub
+
+    Public Sub initEntsprechendKontextMenu()
+        Me.buildContextMenu()
+    End Sub
+
+    Public Sub BringToFront()
+    End Sub
+
+    Public Property GetGraphicsPathRail As System.Drawing.Drawing2D.GraphicsPath
+
+    Public Property XWerte As Object
+
+    Public Property IstAusgewaehlt As Boolean
+
+    Public Property typ As Object
+
+    Public Sub SetiId(ByVal p_ID As Integer)
+        Me.ID = p_ID
+    End Sub
+
+    Public Sub SetIsSelected(ByVal p_Selected As Boolean)
+        Me.Selected = p_Selected
+    End Sub
+
+
+End Class
+
+End Namespace

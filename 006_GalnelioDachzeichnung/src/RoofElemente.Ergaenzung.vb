@@ -1,0 +1,2822 @@
+Imports Galnelio.Dachzeichnung.Controls
+Imports Galnelio.Dachzeichnung.Data
+
+Partial Public Class RoofElemente
+
+
+    Public Property ActualModus As Boolean
+
+    Public Function AddRegionModul(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub AddToSelection()
+    End Sub
+
+
+
+
+    Public Sub AktualisiereStatus()
+    End Sub
+
+    Public Property AktuelleModulbezeichnung As Object
+
+    Public Property AktuellesKabel As Object
+
+
+
+    Public Property AnschlussDoseGroesse As Single
+
+    Public Property AnzahlGetauschterModule As Integer
+
+    Public Property AnzahlMakierterModule As Integer
+
+    Public Property AnzahlSelektierteAnschlussDosen As Integer
+
+    Public Property AnzahlSelektierteGestelle As Integer
+
+    Public Property AnzahlSelektierteSchienen As Integer
+
+    Public Property AnzeigeRand As Object
+
+    Public Function AreGraphicsPathOfAllModulOnRoof(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Sub AreaRangeHide(ByVal p1 As Object)
+    End Sub
+
+    Public Property AreaZoomSelected As Boolean
+
+    Public Property AufstaenderungAbstandHinten As Single
+
+    Public Property AufstaenderungAbstandVorne As Single
+
+    Public Property AufstaenderungOffset_mm As Single
+
+    Public Property AufstaenderungVersatzOben As Object
+
+    Public Property AufstaenderungVersatzUnten As Object
+
+    Public Function AufstaenderungVorhanden() As Boolean
+        Return False
+    End Function
+
+    Public Property AusgewaehlterStrang As Object
+
+    Public Property AusgewaehlterWechselrichter As Object
+
+    Public Property AusgewaehltesModul As Object
+
+    Public Property AuswahlRechteck As RectangleF
+
+    Public Function AutoScrollAktiv() As Object
+        Return Nothing
+    End Function
+
+    Public Property BauelementEbene As Object
+
+    Public Property BefestigungsBreite As Single
+
+
+
+    Public Function BerechneRoofTop() As Object
+        Return Nothing
+    End Function
+
+    Public Function BerechneVerschattung() As Object
+        Return Nothing
+    End Function
+
+    Public Property BereichOben_mm As Single
+
+    Public Property BereichUnten_mm As Single
+
+    Public Property Bereich As RectangleF
+
+
+    Public Sub BereiteStrangverschaltungVor()
+    End Sub
+
+    Public Property Bitmap_Sel As Bitmap
+
+    Public Property Bitmap As Bitmap
+
+    Public Property BlechAbstand_mm As Single
+
+    Public Property BlechBreite_mm As Single
+
+    Public Property BlechStart_mm As Single
+
+    Public Property BorderWidth As Single
+
+    Public Property BreiteDerPanele As Single
+
+    Public Property BufferedGraphic As Object
+
+
+    Public Sub BuildContextMenuDetailH(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuHindernis(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuMarkerL(ByVal p1 As Object)
+    End Sub
+
+    Public Sub BuildContextMenuNeigung(ByVal p1 As Object)
+    End Sub
+
+
+    Public Sub BuildContextMenuStoerObjektineinemFeld()
+    End Sub
+
+
+    Public Sub BuildContextMenuVereinfacht(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ButtonDACHLoeschen(ByVal p1 As Object)
+    End Sub
+
+    Public Property CheckForVerschattung As Boolean
+
+
+
+
+    Public Sub CleanupRoofModuleAfterStatikBerechnung()
+    End Sub
+
+
+
+    Public Sub ClearRoof()
+    End Sub
+
+    Public Function CopyMakierterModulToClipBoard() As Object
+        Return Nothing
+    End Function
+
+
+    Public Function CutMakierterModulToClipBoard() As Object
+        Return Nothing
+    End Function
+
+    Public Property DachDaten As Object
+
+    Public Property DachEbene As Object
+
+    Public Property DachHoehe_mm As Single
+
+
+    Public Sub DachKonstruktionsreset()
+    End Sub
+
+
+
+    Public Property DachPfad As Drawing2D.GraphicsPath
+
+    Public Property DachPunktPositionX_Rel As Object
+
+    Public Property DachRechteck As RectangleF
+
+
+    Public Property Dach_Modus As Boolean
+
+    Public Property Dachflaeche As Object
+
+
+    Public Sub DachkonstruktionenAktualisieren(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property DachmodulMasstabAuswahl As Object
+
+    Public Property DachmodulMasstabProzent As Single
+
+
+
+
+    Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+
+
+
+    Public Property DrawingOffset As PointF
+
+    Public Sub DrawnDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property Ebene_Dach As PictureBox
+
+    Public Property Ebene_Module As PictureBox
+
+    Public Property Ebene_Verschattung As PictureBox
+
+    Public Property EbenenGroesse As PictureBox
+
+
+    Public Property EmpiricalWidth As Single
+
+
+
+    Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
+
+    Public Sub ErmittleKabel()
+    End Sub
+
+
+
+    Public Property ExterneBerechnung As Object
+
+    Public Function FIX_MultipleSelectionOfAModul() As Object
+        Return Nothing
+    End Function
+
+    Public Property FrameAbstandLinks_cm As Single
+
+    Public Property FrameAbstandOben_cm As Single
+
+    Public Property FrameAbstandRechts_cm As Single
+
+    Public Property FrameAbstandUnten_cm As Single
+
+
+
+    Public Property GapSize As Single
+
+    Public Property Geaendert As Boolean
+
+    Public Function GenerateRegionCopy(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property GestellObjekt As Object
+
+
+
+    Public Function GetArrayDachPositionInPixelLeftBottomIsZeroOnModulfield() As Object
+        Return Nothing
+    End Function
+
+    Public Function GetAusgepraegteRegionModul(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+    Public Function GetDachausschnitte(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+    Public Function GetEbenenRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Function GetEinspeisung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Function GetKabel(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetListeAllerObjekte() As Object
+        Return Nothing
+    End Function
+
+
+
+    Public Function GetNachbarAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetPVModulRow(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Function GetProjektionRechteck(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Rectangle
+        Return Nothing
+    End Function
+
+
+
+
+    Public Function GetRegionFromModulBody(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function GetRegionPolygon(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+
+    Public Function GetSperrRegion() As Region
+        Return Nothing
+    End Function
+
+
+
+    Public Property GetUnvalidRegionReal As Object
+
+    Public Property GitGraphik As Object
+
+    Public Property GrundMoniereung As Object
+
+
+    Public Sub HidePVModulForm()
+    End Sub
+
+    Public Property HintergrundbildTransparenzProzent As Single
+
+    Public Property HintergrundbildZoomProzent As Single
+
+    Public Property Hintergrundebene As PictureBox
+
+    Public Property HoeheInMM As Single
+
+    Public Sub HorizontAktualisieren(ByVal p1 As Object)
+    End Sub
+
+
+
+    Public Property IsLoaded As Boolean
+
+
+    Public Property IsLoeschModus As Boolean
+
+    Public Property IsNewRoof As Boolean
+
+
+
+
+    Public Property IsReplacingPVModulEinheitenInStrangverschaltung As Boolean
+
+
+
+    Public Property IsTauschModus As Boolean
+
+    Public Function IsanschlussdoseVertikalSetzen(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IstAbgeleitet As Boolean
+
+
+
+    Public Function IstBlechdach(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+
+    Public Function IstDirekteVerbindungMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property IstFesteFarbskala As Boolean
+
+
+    Public Property IstKontextMenuGeteilt As Boolean
+
+
+    Public Function IstModulPositionGueltig(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property KabelBreite As Single
+
+
+    Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property KabelRichtung As Object
+
+    Public Sub KabelSpeichern()
+    End Sub
+
+
+
+
+
+
+    Public Property KontaktverbindungRect As RectangleF
+
+
+    Public Property Koordinatenebene As Object
+
+    Public Property Laenge_m_Real As Single
+
+    Public Property LattenStart_X As Object
+
+    Public Property ListOfDivisonCount As Integer
+
+    Public Sub LoescheDachnachberechung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+
+    Public Sub MakierteModuleSortieren()
+    End Sub
+
+    Public Function MakierungModuleEinzelneAufheben() As Object
+        Return Nothing
+    End Function
+
+    Public Property ManuellesKabel As Object
+
+    Public Sub MarkiereKabel(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub MarkierungEntfernen()
+    End Sub
+
+    Public Property MarkierungsLayer As Object
+
+    Public Property MarkingStrangVerschaltung As Object
+
+    Public Property MassstabX As Object
+
+    Public Property MassstabY As Object
+
+    Public Property Massstabebene As Object
+
+    Public Property MausAbsolutPosition As Object
+
+    Public Property MaxOffsetVerblechungX_cm As Single
+
+    Public Property MaxOffsetVerblechungY_cm As Single
+
+
+    Public Property Messung As Object
+
+    Public Property MindestAbstand_mm As Single
+
+    Public Sub ModulFelderRasterGrid()
+    End Sub
+
+    Public Sub ModulFieldAbwählen()
+    End Sub
+
+    Public Property ModulID As Integer
+
+    Public Property ModulMarking As Object
+
+    Public Property ModulRasterBereich As RectangleF
+
+    Public Function ModulRasterEntfernen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property ModulTransparenz As Object
+
+    Public Property ModulVerbindungModus As Boolean
+
+
+    Public Property Modulansicht As Object
+
+    Public Sub ModulbilderLaden()
+    End Sub
+
+
+
+
+
+    ''' <summary>Anzahl der anderen Modulfelder, deren Flaeche das Modulfeld mit der ID schneidet.</summary>
+    Public Function ModulfeldSchnittpunkte(ByVal p_ModulfeldID As Integer) As Integer
+        Dim feld As Controls.ModulField = Nothing
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf.ID = p_ModulfeldID Then feld = mf
+        Next
+        If feld Is Nothing Then Return 0
+        Dim anzahl As Integer = 0
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf IsNot feld AndAlso RectangleF.FromLTRB(mf.Left_mm, mf.Top_mm, mf.Right_mm, mf.Bottom_mm).IntersectsWith(RectangleF.FromLTRB(feld.Left_mm, feld.Top_mm, feld.Right_mm, feld.Bottom_mm)) Then anzahl += 1
+        Next
+        Return anzahl
+    End Function
+
+
+    Public Function ModulplatzierungGesperrt() As Boolean
+        Return False
+    End Function
+
+    Public Property Modus As Boolean
+
+    Public Property MouseDownLocation As PointF
+
+
+
+    Public Property MultFaktor As Single
+
+    Public Sub NachVerschieben()
+    End Sub
+
+
+    Public Sub NeuNummerierenModule()
+    End Sub
+
+
+    Public Sub NotifyLanguageChanged()
+    End Sub
+
+    Public Property NullpunktX As Object
+
+    Public Property NullpunktY As Object
+
+    Public Property NumberOfDisturbObjectsSelected As Object
+
+    Public Property OffsetPixel As Single
+
+    Public Property OffsetVerblechungX_cm As Single
+
+    Public Property OffsetVerblechungY_cm As Single
+
+    Public Property Origin_Y As Object
+
+
+
+
+    Public Property PictureBoxDach As PictureBox
+
+    Public Property PictureBoxHintergrund As PictureBox
+
+    Public Property PictureBoxSchatten As PictureBox
+
+
+    Public Property PlacementNeighbourMeasure As Object
+
+    Public Property Platzierungsbereich As RectangleF
+
+    Public Sub PrepareGestellsystem()
+    End Sub
+
+
+
+    Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property PunktEbene As Object
+
+    Public Property Rahmenbreite_cm As Single
+
+    Public Property Rahmenbreite As Single
+
+    Public Sub RaiseDachelementChangedEvent(ByVal p1 As Object)
+    End Sub
+
+
+    Public Property Randabstand As Single
+
+    Public Property RasterHersteller As Object
+
+    Public Property RasterSchlepp As Object
+
+    Public Function RecalcModule() As Object
+        Return Nothing
+    End Function
+
+    Public Sub RecalcRoofEinheit()
+    End Sub
+
+
+
+    Public Property ReferenzModul As Object
+
+    Public Sub RefreshGestellsystem()
+    End Sub
+
+    Public Sub RefreshTableLayout()
+    End Sub
+
+
+
+    Public Sub RemovePVModulsWithWert1(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function RemovePointsFromRegion(ByVal p1 As Object) As Region
+        Return Nothing
+    End Function
+
+
+    Public Sub Removeconnection(ByVal p1 As Object)
+    End Sub
+
+
+
+    Public Sub ResetSelection(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub ResetStatikErgebnis()
+    End Sub
+
+    Public Sub ResizeWidth()
+    End Sub
+
+    Public Property ResizingFactor As Single
+
+
+    Public Sub RoofAusblendungLoeschen()
+    End Sub
+
+
+
+    Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseDown(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseMove(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub RoofElemente_MouseUp(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property RoofPointPositionRel As Object
+
+
+
+
+    Public Property RoofTop As RectangleF
+
+    Public Sub RoofpointInfoAktualisieren(ByVal p1 As Object)
+    End Sub
+
+
+    Public Property RoofpointsSet As Boolean
+
+    Public Property SEDM_Abstand_vom_Rand As Single
+
+    Public Property SEDM_Abstand_vom_unteren_Rand As Single
+
+    ''' <summary>Region in Zeichnungseinheiten auf die aktuelle Skalierung gebracht.</summary>
+    Public Function ScaleRegion(ByVal p_Region As Region) As Region
+        Dim skaliert As Region = p_Region.Clone()
+        Using matrix As New Drawing2D.Matrix()
+            matrix.Scale(Me.ScaleFactor, Me.ScaleFactor)
+            skaliert.Transform(matrix)
+        End Using
+        Return skaliert
+    End Function
+
+    ''' <summary>Laenge in cm in Pixel der aktuellen Skalierung, hoechstens so gross wie der verfuegbare Platz.</summary>
+    Public Function ScaleToPixel(ByVal p_Laenge_cm As Single, ByVal p_Verfuegbar_px As Integer) As Single
+        Return System.Math.Min(p_Laenge_cm * Me.ScaleFactor, p_Verfuegbar_px)
+    End Function
+
+    Public Sub SchattenBerechnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SchattenZeichnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+
+    Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+
+    Public Property SelectedDachobjektIndex As Integer
+
+    Public Property SelectedElement As Object
+
+    Public Property SelectedModulID As Integer
+
+    Public Sub SelectedModulShiftEnd(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property SelectedRoofPoints As PointF()
+
+    Public Property SelectionRectangle As RectangleF
+
+    Public Function SendNextRecalcToBack() As Object
+        Return Nothing
+    End Function
+
+    Public Sub SetCenteredModules()
+    End Sub
+
+
+    Public Function SetKontactverbindingendpunkt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+
+
+    Public Sub SetSchienen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub SetStatikAnzeige(ByVal p1 As Object)
+    End Sub
+
+
+    Public Sub SetzeKabelmodus(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ShowModulFields()
+    End Sub
+
+    Public Function ShowModulverschiebung(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub ShowRoofpointShift(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+    Public Property ShowVerschiebungsInfo As Boolean
+
+
+    Public Property SichtbareModuleAnzahl As Integer
+
+    Public Property SimuBildFrei As PictureBox
+
+    Public Property SizeX As Object
+
+    Public Property SnapToModulRaster As Boolean
+
+    Public Property SparrenAbstand_mm As Single
+
+    Public Property SparrenStaerke_mm As Single
+
+    Public Property SparrenStart_mm As Single
+
+    Public Sub SpracheAnwenden(ByVal p1 As Object)
+    End Sub
+
+
+    Public Property SpurEbene As Object
+
+    Public Property SpurLayer As Object
+
+    Public Property SpurPinsel As Object
+
+    Public Property Strangrichtung As Object
+
+    Public Property StrangverschaltungAktiv As Boolean
+
+    Public Sub StrangverschaltungAktualisieren()
+    End Sub
+
+
+
+    Public Function StrangverschaltungMoeglich() As Boolean
+        Return False
+    End Function
+
+    Public Function TauscheMitUrspruenglichMakiertenModulen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property Toleranz_mm As Single
+
+    Public Property Toleranz As Single
+
+    Public Sub ToogleRoofDesing(ByVal p1 As Object)
+    End Sub
+
+    Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+    Public Property Ueberstand_mm As Single
+
+
+
+
+
+
+    Public Sub UpdateModulListe()
+    End Sub
+
+    Public Sub UpdatePVModulZusammengehoerigeListe()
+    End Sub
+
+    Public Sub UpdatePunkt2Punkt()
+    End Sub
+
+
+
+    Public Sub UpdateStatikEingaben()
+    End Sub
+
+    Public Sub UpdateStrangVerschaltung()
+    End Sub
+
+    Public Sub UpdateVerschattungPVModul(ByVal p1 As Object)
+    End Sub
+
+    Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+
+
+    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    End Sub
+
+    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
+    End Sub
+
+
+    Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
+    End Sub
+
+
+    Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+    Public Property VerblechungOffsetLinks As Single
+
+    Public Property VerblechungOffsetOben As Single
+
+    Public Property VerblechungOffsetRechts As Single
+
+    Public Property VerblechungOffsetUnten As Single
+
+    Public Sub VerkabelungsEbeneVorbereiten()
+    End Sub
+
+
+    Public Sub VorVerschieben()
+    End Sub
+
+
+    Public Property ZeichenLayer As Object
+
+    Public Property Zeichenebene As Object
+
+    Public Property Zeichenflaeche As Object
+
+    Public Sub ZeichneAufspannrahmen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub ZeichneAufstaenderung()
+    End Sub
+
+    Public Sub ZeichneDach(ByVal p1 As Object)
+    End Sub
+
+    Public Sub ZeichneKabeltrassen()
+    End Sub
+
+    Public Sub ZeichneModulansicht()
+    End Sub
+
+
+    Public Sub ZeichneStraenge()
+    End Sub
+
+    Public Sub ZeichneStrangLegende()
+    End Sub
+
+    Public Sub ZeichneWechselrichter()
+    End Sub
+
+
+
+    Public Property Zeichung2D_Size_px As Single
+
+    Public Property Zeichung2D_Sqm_cm As Single
+
+    Public Function ZeigeAuswahlrahmen(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub ZoomFeldAuswaehlen()
+    End Sub
+
+    Public Property ZoomHandVerschiebung As PointF
+
+    Public Property _StrangAendernSelectMarkedKabel As Object
+
+    Public Sub addKabelBetweenTwoAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub addModulAtPosition(ByVal p1 As Object)
+    End Sub
+
+    Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub aktualisiereDachModus(ByVal p1 As Object)
+    End Sub
+
+
+
+    Public Sub aktualisierePowerFormular()
+    End Sub
+
+    Public Sub aktualisiereRaster(ByVal p1 As Object)
+    End Sub
+
+    Public Sub aktualisiereStrangverschaltung()
+    End Sub
+
+    Public Property aktuelleMausPosition As Object
+
+    Public Sub alleModuleEinesWechselrichtersSelectieren(ByVal p1 As Object)
+    End Sub
+
+    Public Property anzahlModuleInReihe As Integer
+
+    Public Property anzahlSelektierteModule As Integer
+
+
+    Public Sub berechneZusammengefassteModulfelder()
+    End Sub
+
+    Public Property blechdachProfil As Object
+
+    Public Property breiteDachkonstruktion As Single
+
+    Public Sub buildContextMenuStrangverschaltungPVModul(ByVal p1 As Object)
+    End Sub
+
+    Public Sub buildContextMenuStrangverschaltungStrang(ByVal p1 As Object)
+    End Sub
+
+    Public Sub changeKabelColorBySelectionAndCreation()
+    End Sub
+
+
+    Public Function checkWrStrang_Key(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+
+
+
+
+    Public Property cmTOpx As Object
+
+    Public Property cm_breite_wiederholung As Single
+
+    Public Property cm_hoehe_wiederholung As Single
+
+
+    Public Function copyAndPasteObjekt(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub copyAndPasteStoerobjekt(ByVal p1 As Object)
+    End Sub
+
+    Public Function createAddIn(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function createPVModulColor(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property dachZeichnung As Object
+
+
+    Public Property decAnschlussDoseAbstandDurchmesser As Single
+
+    Public Sub deleteAllModulFields()
+    End Sub
+
+
+
+
+    Public Sub deleteSelectetModulField()
+    End Sub
+
+
+    Public Property dickePVModulmitZoom As Single
+
+    Public Function draggedOverGraphics(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Function entferneModulAusErstemStrang(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+    Public Property gesamtBreite As Single
+
+
+
+
+
+
+
+
+    Public Function getAufstaenderung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getAuslegungsrichtungDerReihe() As Object
+        Return Nothing
+    End Function
+
+    Public Function getAzimuth() As Object
+        Return Nothing
+    End Function
+
+    Public Function getBitmap() As Object
+        Return Nothing
+    End Function
+
+    Public Property getBoundsAsRectangleF As RectangleF
+
+    Public Property getCheckPasteModeOnly As Boolean
+
+
+    Public Function getDachRegion_cm() As Object
+        Return Nothing
+    End Function
+
+
+
+
+
+
+    Public Property getGapBottom As Object
+
+    Public Property getGapLeft As Object
+
+    Public Property getGapRight As Object
+
+    Public Property getGapTop As Object
+
+    Public Property getGlobaleGroesenaenderunggX As Object
+
+    Public Property getGlobaleGroesenaenderunggY As Object
+
+    Public Function getHoeheDachElementBySparrenIDinM(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getHoeheDachElementStartinM() As Object
+        Return Nothing
+    End Function
+
+    Public Function getIDvonPVModul_FromPVModulID(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getKabelVonKabelelement(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getLinienbreite As Single
+
+
+    Public Function getModulControl(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulEckpunkt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getModulePerAnschlussDose(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Property getOffsetGraphicsPathVorhandenerObjekteAmDach_mm As Single
+
+
+
+
+
+    Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
+        Return Nothing
+    End Function
+
+
+
+    Public Function getQuerlatteArt(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Function getRahmenbreite() As Object
+        Return Nothing
+    End Function
+
+    Public Function getReferenzDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Function getSelectedModuleValidRegion() As Region
+        Return Nothing
+    End Function
+
+
+    Public Function getSelektiertePVModuleGraphicsPath(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
+        Return Nothing
+    End Function
+
+    Public Function getSelektiertesObjektRect() As RectangleF
+        Return Nothing
+    End Function
+
+    Public Function getValidRegionOhneSelektierteModule(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Property getXMax As Object
+
+    Public Property getXMin As Object
+
+    Public Property getYMax As Object
+
+    Public Property getYMin As Object
+
+
+    Public Function gibScrollContainer() As Object
+        Return Nothing
+    End Function
+
+    Public Property hasChanged As Boolean
+
+    Public Property hasLastMouseActionOnlyMoved As Boolean
+
+    Public Property i_Ruhepunkt As Object
+
+
+
+    Public Function isAnschlussdosenClockwise(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isEbene() As Boolean
+        Return False
+    End Function
+
+    Public Property isFlachdach As Boolean
+
+    Public Function isInMarkedArea(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+
+    Public Function isKabelAnfang(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isKabelEnde(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function isNotConnectedToPoint(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property isStrangVerschaltungActiv As Boolean
+
+    Public Property isVirtuelMode As Boolean
+
+    Public Function istAnschlussDoseSchonAktivierterAnfangsPunkt(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+
+    Public Property istHintergrundbildGeladen As Boolean
+
+
+    Public Function istModulAnschlussGleicheSeite(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulAnschlussGleicherStrang(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulMontageHochkantMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulMontageNebenDemAnderenModulMoeglich(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulQuerkant(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModulVerkabelt(ByVal p1 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istModuleAnPosition(ByVal p1 As Object, ByVal p2 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Function istRestloch(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+        Return False
+    End Function
+
+    Public Property istStrangverschaltungAktiv As Boolean
+
+    Public Property istVerschaltungsModus As Boolean
+
+    Public Sub kabelComponentVerschieben()
+    End Sub
+
+    Public Sub kabelDesAktivenModulsAbbrechenUndNeuZeichnen(ByVal p1 As Object)
+    End Sub
+
+    Public Sub kabelNachLinksErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachObenErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachRechtsErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub kabelNachUntenErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+    ''' <summary>True, wenn Kabel Punkt fuer Punkt per Klick gezeichnet werden.</summary>
+    Public Function klickModusKabelzeichnung() As Boolean
+        Return Me.parentRoof.ModusKabelZeichnen = enumModusKabelZeichnen.Wegpunkte
+    End Function
+
+    Public Sub kontextAnpassen()
+    End Sub
+
+    Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub loescheModulfelder(ByVal p1 As Object)
+    End Sub
+
+    Public Property m_AnschlusskabelueberhangEnde As Single
+
+    Public Property m_Anschlusskabelueberhang As Single
+
+    Public Property m_PixelProM As Object
+
+    Public Property m_moduleAbstand As Single
+
+
+    Public Property markierterBereich As RectangleF
+
+    Public Property mausmodusAuswahl As Object
+
+    Public Property maximalAnbauenAktiv As Boolean
+
+    Public Sub naechstenKabelpunktSelektieren()
+    End Sub
+
+
+
+    Public Function objGraphikZeichnung(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub onModulAnordnungGeaendert(ByVal p1 As Object)
+    End Sub
+
+    Public Property p_OS As Single
+
+    Public Property p_Offset As Single
+
+    Public Property panelDraw As Object
+
+    Public Property panelOffset As Single
+
+
+    Public Function pictureBoxRoof_MouseDown(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Sub pointToRoofPoint(ByVal p1 As Object)
+    End Sub
+
+    Public Property positionInMM As PointF()
+
+    Public Function prüfeVerbindungsHandles() As Boolean
+        Return False
+    End Function
+
+    Public Property pvModulGroesseSkaliertIn_cmHoehe As Single
+
+    Public Property pvModulGroesseSkaliertIn_cm As Single
+
+    Public Property raster As Object
+
+
+
+    Public Sub removeDisturbObjekt(ByVal p1 As Object)
+    End Sub
+
+
+    Public Sub reorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function reorderModuleEinesWechselrichters(ByVal p1 As Object, ByVal p2 As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Sub res_InstanceCreateModulliste(ByVal p1 As Object)
+    End Sub
+
+
+
+    Public Sub reverseReorderModuleEinesStrangesNachKabelanzahl(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property roof_height_cm As Single
+
+    Public Property roof_width_cm As Single
+
+
+    Public Sub saveRoofBuffer()
+    End Sub
+
+    Public Sub scapeBorder(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    End Sub
+
+
+
+
+
+    Public Sub setDruckDisturZone(ByVal p1 As Object)
+    End Sub
+
+    Public Function setGridBase(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+    Public Sub setPVModulActive(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Sub setVertikalOderHorizontalGridOnSelectedDachkonstruktion()
+    End Sub
+
+
+    Public Sub setzeAufstaenderung(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+
+
+
+
+    Public Sub setzeStrangNummer(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+    Public Sub sortiereHorVertKabel(ByVal p1 As Object)
+    End Sub
+
+    Public Property ssDach As Region
+
+    Public Sub strangSelektieren(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property tempMasstab_px_mm As Single
+
+    Public Sub transparentesModul(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property ttDachdaten As Object
+
+
+    Public Sub updateDatagrid()
+    End Sub
+
+
+
+    Public Sub zeichneStrangverschaltungNeu(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+
+
+    ''' <summary>Abstand der Kabel zueinander und zur Anschlussdose.</summary>
+    Public Property KabelAbstand_cm As Single
+
+
+
+
+
+    ''' <summary>Groesse eines Dachpunktes in Pixel bei der aktuellen Skalierung.</summary>
+    Public ReadOnly Property RoofpointSize_px As Single
+        Get
+            Return Me.RoofpointSize_cm * Me.ScaleFactor
+        End Get
+    End Property
+
+    Public Shared Function IsControlKeyPressed() As Boolean
+        Return (Control.ModifierKeys And Keys.Control) = Keys.Control
+    End Function
+
+    Public Property DIRECTMODE As Boolean
+    Public Property ANZEIGEMODUS_SeitenAnsicht As Boolean
+
+    Private Shared Function GetText(ByVal p_TextNr As Integer) As String
+        Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+    End Function
+
+    Private Shared Function getMsg(ByVal p_TextKey As String) As String
+        Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    Private Shared Function MeasureString(ByVal p_Graphic As Graphics, ByVal p_Text As String, ByVal p_Font As Font) As SizeF
+        Return p_Graphic.MeasureString(p_Text, p_Font)
+    End Function
+
+    Private Shared Function ObjectInString(ByVal p_Objekt As Object) As String
+        If p_Objekt Is Nothing Then Return String.Empty
+        Return p_Objekt.ToString()
+    End Function
+
+    ''' <summary>Liest Texte der eingestellten Sprache ueber Schluessel oder Nummer.</summary>
+    Private Class SprachTexte
+        Public Function GetString(ByVal p_TextKey As String) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+        End Function
+        ''' <summary>Text der Nummer, oder der Ersatztext, wenn die Sprache keinen hat.</summary>
+        Public Function getItemOrText(ByVal p_TextNr As Integer, ByVal p_Bereich As String, ByVal p_Ersatz As String) As String
+            Dim text As String = Galnelio.Sprache.Sprache.getText(p_TextNr)
+            If String.IsNullOrEmpty(text) Then Return p_Ersatz
+            Return text
+        End Function
+        Public ReadOnly Property RoofComplete As String
+            Get
+                Return "RoofComplete"
+            End Get
+        End Property
+        Public ReadOnly Property Item(ByVal p_TextNr As Integer) As String
+            Get
+                Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+            End Get
+        End Property
+    End Class
+
+    Private Shared ReadOnly s_SprachTexte As New SprachTexte()
+
+    Private Shared ReadOnly Property BaseLanguage As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property rResolver As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Language As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+    Public Sub AddKabelWegpunkt()
+    End Sub
+
+    Public Sub AddKabel(ByVal p1 As Object)
+    End Sub
+
+    Public Property AnzahlAusgewaehlteModule As Integer
+
+    Public Function Ausschneiden() As Object
+        Return Nothing
+    End Function
+
+    Public Property BackgroundImageVirtuellPVModul As Object
+
+    Public Property BackgroundPicture As PictureBox
+
+    Public Property DistanceFromGround As Object
+
+    Public Property EavesDistance As Object
+
+    Public Property Einteilung As Object
+
+    Public Function GetAktivesKabel() As Object
+        Return Nothing
+    End Function
+
+
+
+
+
+
+
+    Public Function GetKabelOffsetPixel() As Object
+        Return Nothing
+    End Function
+
+
+
+
+    Public Property HasFirst As Boolean
+
+    Public Function HintergrundBild_Load() As Object
+        Return Nothing
+    End Function
+
+
+    Public Property HooksPicture As PictureBox
+
+    Public Property IsDrawing As Boolean
+
+    Public Property ModulDreieckQuer As Object
+
+    Public Property ModulDreieck As Object
+
+    Public Property ModulQuer As Object
+
+    Public Property ModuleSlope_math As Object
+
+    Public Property ModulsPicture As PictureBox
+
+    Public Property Modul As Object
+
+    Public Sub MoveSelectedStructure(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Property PictureBoxDrehung As PictureBox
+
+    Public Property PictureBoxGenerator As PictureBox
+
+    Public Sub PlaceModulAt(ByVal p1 As Object)
+    End Sub
+
+
+    Public Property RoofSize As Single
+
+    Public Property RoofdisplayModus As Boolean
+
+    Public Property RotationAngleModul As Object
+
+    Public Sub SelectAnschlussDosenInMarkRectangle()
+    End Sub
+
+    Public Sub SelectStrangElements()
+    End Sub
+
+
+    Public Property ShowModulRaster As Boolean
+
+    Public Function SkaliereRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Region
+        Return Nothing
+    End Function
+
+    Public Property SkewedLengthTile As Object
+
+    Public Property StatikVorhanden As Object
+
+    Public Property ZeichneAusDateiIsGueltig As Object
+
+    Public Property addDBInfo As Object
+
+    Public Function aktualisiereAnsicht() As Object
+        Return Nothing
+    End Function
+
+    Public Function drawRoof() As Object
+        Return Nothing
+    End Function
+
+    Public Function einfuegen() As Object
+        Return Nothing
+    End Function
+
+    Public Property gesperrt As Boolean
+
+
+
+    Public Property hatElemente As Boolean
+
+    Public Property hatModulbilder As Boolean
+
+    Public Property istStatikUngueltig As Boolean
+
+    Public Function kopieren() As Object
+        Return Nothing
+    End Function
+
+    Public Sub neuSelectiertesElementMerken(Optional ByVal p1 As Object = Nothing)
+    End Sub
+
+    Public Sub ruecksetzeKabelSelectiertenstatus(ByVal p1 As Object, ByVal p2 As Object)
+    End Sub
+
+    Public Function seitenansichtAnzeigen(ByVal p1 As Object) As Object
+        Return Nothing
+    End Function
+
+
+
+
+
+
+    ''' <summary>True, wenn die Position auf der freien Dachflaeche liegt und kein Dachobjekt sie belegt.</summary>
+    Friend Function IstPositionFrei(ByVal p_Position As PointF) As Boolean
+        If m_RoofRegionFree Is Nothing OrElse Not m_RoofRegionFree.IsVisible(p_Position) Then Return False
+        If m_ListeStoerObjekte IsNot Nothing Then
+            For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
+                If New Rectangle(objekt.Left, objekt.Top, objekt.Width, objekt.Height).Contains(Point.Round(p_Position)) Then Return False
+            Next
+        End If
+        Return True
+    End Function
+
+
+    ''' <summary>
+    ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
+    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module, Schienen,
+    ''' Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
+    ''' toDatenDachzeichnung sie schreibt.
+    ''' </summary>
+    Public Sub RoofEinlesen(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
+        If p_DatenDachzeichnung Is Nothing Then Exit Sub
+
+        If p_DatenDachzeichnung.ListeDachEckpunkte IsNot Nothing AndAlso p_DatenDachzeichnung.ListeDachEckpunkte.Count > 0 Then
+            ' Gespeichert ist nach oben ab dem tiefsten Punkt (mm); gezeichnet wird nach unten ab
+            ' dem hoechsten Punkt (cm). Der Ursprung liegt links unten auf der Hoehe des tiefsten
+            ' Punktes: bei Punkten mit Y 0 und 6000 mm liegt er bei 600 cm, der Punkt mit Y 6000
+            ' bei 0 cm.
+            Dim hoechstesY_mm As Single = Single.MinValue
+            For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
+                hoechstesY_mm = System.Math.Max(hoechstesY_mm, eckpunkt.DirektePosition_mm.Y)
+            Next
+            Dim punkte_cm As New List(Of PointF)
+            For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
+                punkte_cm.Add(New PointF(eckpunkt.DirektePosition_mm.X / 10.0F, (hoechstesY_mm - eckpunkt.DirektePosition_mm.Y) / 10.0F))
+            Next
+            Me.InitRoof(punkte_cm.ToArray(), True, True)
+            Me.Origin_cm = New PointF(0, hoechstesY_mm / 10.0F)
+        End If
+
+        Me.LeseDachkonstruktionEin(p_DatenDachzeichnung)
+        Me.LeseQuerlattungEin(p_DatenDachzeichnung)
+        Me.LesePVModulFelderEin(p_DatenDachzeichnung)
+        Me.LesePVModuleEin(p_DatenDachzeichnung)
+        Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
+        Me.LeseSchienenEin(p_DatenDachzeichnung)
+        Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
+        Me.LeseBuegelEin(p_DatenDachzeichnung)
+        Me.LeseVerblechungEin(p_DatenDachzeichnung)
+        Me.LeseSchattenEin(p_DatenDachzeichnung)
+        Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
+        Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
+    End Sub
+
+
+    ''' <summary>True, wenn sich die Strecken (x1,y1)-(x2,y2) und (x3,y3)-(x4,y4) schneiden; Beruehrung an den Enden zaehlt nicht.</summary>
+    Public Function isIntersect(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single,
+                                ByVal x3 As Single, ByVal y3 As Single, ByVal x4 As Single, ByVal y4 As Single) As Boolean
+        Dim nenner As Single = (x2 - x1) * (y4 - y3) - (y2 - y1) * (x4 - x3)
+        ' Parallele Strecken schneiden sich nicht.
+        If nenner = 0 Then Return False
+        Dim t As Single = ((x3 - x1) * (y4 - y3) - (y3 - y1) * (x4 - x3)) / nenner
+        Dim u As Single = ((x3 - x1) * (y2 - y1) - (y3 - y1) * (x2 - x1)) / nenner
+        Return t > 0 AndAlso t < 1 AndAlso u > 0 AndAlso u < 1
+    End Function
+
+    ''' <summary>Linker Rand des Modulfeldes mit der ID in mm, 0 wenn es das Feld nicht gibt.</summary>
+    Public Function ModulfeldX(ByVal p_ModulfeldID As Integer) As Decimal
+        For Each mf As Controls.ModulField In Me.ListeModulFelder
+            If mf.ID = p_ModulfeldID Then Return CDec(mf.Left_mm)
+        Next
+        Return 0
+    End Function
+
+    Private Shared Sub Log(ByVal p_Text As String)
+        System.Diagnostics.Trace.WriteLine(p_Text)
+    End Sub
+
+    ''' <summary>Vor dem Oeffnen des Dach-Kontextmenues: Eintraege passend zur Ansicht setzen.</summary>
+    Private Sub checkContextMenu(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.AnsichtGeandertUndSetztKontextMenue()
+        Me.checkBearbeitenItemAnzeigen()
+    End Sub
+
+    ''' <summary>Farbe der Linien von Sueden nach Westen/Norden in der Ausrichtungsanzeige.</summary>
+    Public ReadOnly Property getOTWDrawingPen As Color
+        Get
+            Return Color.DarkBlue
+        End Get
+    End Property
+
+    ''' <summary>Von Modulen belegte Flaeche der Zeichnung.</summary>
+    Public ReadOnly Property BelegterBereich As Region
+        Get
+            Dim bereich As New Region(Rectangle.Empty)
+            For Each modul As Controls.PVModul In Me.ListePVModule
+                bereich.Union(New Rectangle(modul.Left, modul.Top, modul.Width, modul.Height))
+            Next
+            Return bereich
+        End Get
+    End Property
+
+    ''' <summary>Abstand des aeusseren Rahmens um die Zeichnung in cm: die halbe Dachpunktgroesse.</summary>
+    Public ReadOnly Property getOuterRectOffset As Single
+        Get
+            Return Me.RoofpointSize_cm / 2
+        End Get
+    End Property
+
+    ''' <summary>Anschlussdose des Moduls, das ueber dem Modul der gegebenen Dose liegt.</summary>
+    Public Function getAnschlussDoseZuModulOben(ByVal p_AnschlussDose As Controls.AnschlussDosePVModul) As Controls.AnschlussDosePVModul
+        If p_AnschlussDose Is Nothing Then Return Nothing
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.IDAnschlussDose = p_AnschlussDose.IDAnschlussDose Then
+                Dim modulOben As Controls.PVModul = getPVModulLautRichtungVonReferenzModul(Galnelio.Typ.Richtung.OBEN, modul, Me.ListePVModule)
+                If modulOben Is Nothing Then Return Nothing
+                Return Me.getAnschlussDoseUeberID(modulOben.IDAnschlussDose)
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Das gerade bearbeitete Kabel der Kabeltrasse.</summary>
+    Public Property getSelectedRaceway As Controls.Kabel
+
+    ''' <summary>
+    ''' Setzt den Massstab der Zeichnung (Pixel je cm) und rechnet alle Elemente auf ihn um.
+    ''' </summary>
+    Public Sub SetScale(ByVal p_ScaleFactor As Single)
+        m_ScaleFactor = p_ScaleFactor
+        Dim x As Single = m_OffsetXTemp_cm
+        Dim y As Single = m_OffsetYTemp_cm
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            ScaleModul(modul, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            ScaleDachobjekt(objekt, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each schiene As Controls.Rail In Me.ListeSchienen
+            ScaleRail(schiene, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each haken As Controls.RafterPoint In Me.RafterPoints
+            ScaleRafterPoint(haken, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
+            ScaleDachkonstruktion(dk, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each buegel As Controls.Buegel In Me.ListeBuegel
+            ScaleBuegel(buegel, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each blech As Controls.Verblechung In Me.ListeVerblechungen
+            ScaleVerblechung(blech, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each dose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+            ScaleAnschlussDose(dose, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        For Each kabel As Controls.Kabel In Me.listeKabel
+            ScaleKabel(kabel, p_ScaleFactor, p_ScaleFactor, x, y)
+        Next
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Vergroessert den Massstab um den Faktor; 1 rechnet die Elemente auf den aktuellen Massstab um.</summary>
+    Public Sub setRoofScale(ByVal p_Faktor As Single)
+        Me.SetScale(m_ScaleFactor * p_Faktor)
+    End Sub
+
+    Public Sub RoofScale(ByVal p_Faktor As Single)
+        Me.setRoofScale(p_Faktor)
+    End Sub
+
+    Private Shared ReadOnly Property LanguageItems As SprachTexte
+        Get
+            Return s_SprachTexte
+        End Get
+    End Property
+
+
+    ''' <summary>Flaeche des Daches (Umriss der Dachpunkte).</summary>
+    Public ReadOnly Property DachRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    Public Function GetDachRegion() As Region
+        Return m_RoofRegion
+    End Function
+
+    Public ReadOnly Property GetRegion As Region
+        Get
+            Return m_RoofRegion
+        End Get
+    End Property
+
+    ''' <summary>Gueltige Dachflaeche: Dach ohne Ueberstaende.</summary>
+    Public Function GetRealRegion() As Region
+        Return m_RoofRegionValid
+    End Function
+
+    ''' <summary>Freie Dachflaeche: gueltige Flaeche ohne Dachobjekte.</summary>
+    Public ReadOnly Property FreieDachRegion As Region
+        Get
+            Return m_RoofRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Der Teil der Region, der auf der freien Dachflaeche liegt.</summary>
+    Public Function getFreieRegion(ByVal p_Region As Region) As Region
+        Dim frei As Region = p_Region.Clone()
+        If m_RoofRegionFree IsNot Nothing Then frei.Intersect(m_RoofRegionFree)
+        Return frei
+    End Function
+
+    Public ReadOnly Property RandRegion As Region
+        Get
+            Return m_RandRegion
+        End Get
+    End Property
+
+    Public ReadOnly Property RegionFreeUnselect As Region
+        Get
+            Return m_RoofUnselectedRegionFree
+        End Get
+    End Property
+
+    ''' <summary>Ungueltige Bereiche (Raender), beim Aktualisieren der Regionen gesammelt.</summary>
+    Public Property UnvalidRegion As New Region(Rectangle.Empty)
+
+    ''' <summary>Die Region beschraenkt auf die Dachflaeche.</summary>
+    Public Function BereinigeRegion(ByVal p_Region As Region) As Region
+        Dim bereinigt As Region = p_Region.Clone()
+        If m_RoofRegion IsNot Nothing Then bereinigt.Intersect(m_RoofRegion)
+        Return bereinigt
+    End Function
+
+    ''' <summary>True, wenn die Region ganz auf dem Dach liegt.</summary>
+    Public Function PasstAufsDach(ByVal p_Region As Region, ByVal p_DachRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_DachRegion)
+    End Function
+
+    Public Function RegionIsInRegion(ByVal p_Region As Region, ByVal p_Umgebung As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_Umgebung)
+    End Function
+
+    Public Function IsRegionInsideRoof(ByVal p_Region As Region, ByVal p_RoofRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(p_Region, p_RoofRegion)
+    End Function
+
+    ''' <summary>True, wenn sich die beiden Regionen ueberdecken.</summary>
+    Public Function IsRegionIntersectingRegion(ByVal p_Region1 As Region, ByVal p_Region2 As Region) As Boolean
+        If p_Region1 Is Nothing OrElse p_Region2 Is Nothing Then Return False
+        Dim schnitt As Region = p_Region1.Clone()
+        schnitt.Intersect(p_Region2)
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad ein Objekt aus dem Pfad der vorhandenen Objekte beruehrt.</summary>
+    Public Function IsPathIntersectingObjects(ByVal p_Graphics As Graphics, ByVal p_Objekte As Drawing2D.GraphicsPath, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Objekte Is Nothing OrElse p_Pfad Is Nothing Then Return False
+        Dim schnitt As New Region(p_Objekte)
+        schnitt.Intersect(New Region(p_Pfad))
+        Return Not schnitt.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz in der gueltigen Region liegt.</summary>
+    Public Function IstBereichFrei(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), p_GueltigeRegion)
+    End Function
+
+    ''' <summary>True, wenn die Flaeche des Pfades ganz im Dachumriss liegt.</summary>
+    Public Function IstBereichInnerhalb(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
+        Return Me.IsRegionInRegion(New Region(p_BereichPfad), New Region(p_DachPfad))
+    End Function
+
+    ''' <summary>True, wenn ein Teil des Pfades ausserhalb der gueltigen Dachflaeche liegt.</summary>
+    Public Function istAusserhalbDach(ByVal p_Graphics As Graphics, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_PfadVerschoben As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        Dim ausserhalb As New Region(p_PfadVerschoben)
+        If m_RoofRegionValid IsNot Nothing Then ausserhalb.Exclude(m_RoofRegionValid)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn der Pfad eines Dachobjekts aus der Region hinausragt.</summary>
+    Public Function ChkDachobjektAusserhalbRegion(ByVal p_Dach As RoofElemente, ByVal p_Graphics As Graphics, ByVal p_Region As Region, ByVal p_Pfad As Drawing2D.GraphicsPath, ByVal p_MitRand As Boolean) As Boolean
+        If p_Region Is Nothing Then Return True
+        Dim ausserhalb As New Region(p_Pfad)
+        ausserhalb.Exclude(p_Region)
+        Return Not ausserhalb.IsEmpty(p_Graphics)
+    End Function
+
+    ''' <summary>True, wenn sich die Flaechen der beiden Pfade schneiden.</summary>
+    Public Function pfadeUeberschneidenSich(ByVal p_Flaeche As Object, ByVal p_Pfad1 As Drawing2D.GraphicsPath, ByVal p_Pfad2 As Drawing2D.GraphicsPath, ByVal p_RandZaehlt As Boolean) As Boolean
+        If p_Pfad1 Is Nothing OrElse p_Pfad2 Is Nothing Then Return False
+        Dim schnitt As New Region(p_Pfad1)
+        schnitt.Intersect(New Region(p_Pfad2))
+        Return Not schnitt.IsEmpty(Me.Graphics)
+    End Function
+
+
+    ''' <summary>Anschlussdose des Moduls mit dem Namen.</summary>
+    Public Function getAnschlussDoseFuerModul(ByVal p_ModulName As String) As Controls.AnschlussDosePVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_ModulName Then Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Anschlussdose des Moduls mit der ID.</summary>
+    Public Function RoofControlToPVModulToAnschlussDose(ByVal p_ModulID As Integer) As Controls.AnschlussDosePVModul
+        Dim modul As Controls.PVModul = Me.getPVModulAusListe(p_ModulID)
+        If modul Is Nothing Then Return Nothing
+        Return Me.getAnschlussDoseUeberID(modul.IDAnschlussDose)
+    End Function
+
+
+    ''' <summary>
+    ''' Prueft nach dem Einlesen jedes Modul: ein Modul, das ganz auf der freien Dachflaeche liegt,
+    ''' wird wieder bedienbar; ein fehlerhaft liegendes Modul bleibt gesperrt.
+    ''' </summary>
+    Public Sub FehlerhafteModuleEinlesen(ByVal p_KragArm_mm As Decimal, ByVal p_endKlemmenAbstand_mm As Decimal, ByVal p_relevanteDkAusrichtungVertikal As Boolean)
+        Dim freierBereich As Region = Me.GetRegionValid()
+        Dim dachBereich As Region = Me.GetRegionValidReal(0, False)
+        Dim grafik As Graphics = Me.Graphics
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If Me.IsModulOnRoofFreeReal(modul, freierBereich, dachBereich, grafik, False, False) Then
+                modul.ChangeControllable(True)
+            End If
+        Next
+    End Sub
+
+
+    ''' <summary>Sichtbarer Teil der Zeichenflaeche in Pixel, in Koordinaten dieser Flaeche.</summary>
+    Public Function GetRectangleFSichtbarerBereich() As RectangleF
+        Dim sichtbar As New RectangleF(0, 0, Me.Width, Me.Height)
+        If Me.Parent IsNot Nothing Then
+            sichtbar.Intersect(New RectangleF(-Me.Left, -Me.Top, Me.Parent.ClientSize.Width, Me.Parent.ClientSize.Height))
+        End If
+        Return sichtbar
+    End Function
+
+    Public Function GetMarkRectangle() As RectangleF
+        Return m_MarkRectAngleF
+    End Function
+
+    Public Sub ResetMarkRectangle()
+        m_MarkRectAngleF = RectangleF.Empty
+    End Sub
+
+    Public Function GetSelectedRoofpoint() As Integer
+        Return m_SelectedRoofpointID
+    End Function
+
+    Public Sub deSelectAnschlussDosenUndKabel()
+        Me.deselectAnschlussdosen()
+        Me.deselectKabel()
+    End Sub
+
+    ''' <summary>Hebt die Auswahl von Modulen, Anschlussdosen und Kabeln auf.</summary>
+    Public Sub auswahlAufheben()
+        Me.DeselectAllSelectedModule()
+        Me.deSelectAnschlussDosenUndKabel()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel der Zeichnung in mm: 150 px bei Versatz 50 und Massstab 2 px/cm sind 500 mm.</summary>
+    Public Function PixelToMM(ByVal p_Pixel As Single, ByVal p_Versatz As Single) As Single
+        Return (p_Pixel - p_Versatz) / Me.ScaleFactor * 10
+    End Function
+
+    ''' <summary>Bildschirmpunkt der Zeichnung in mm auf dem Dach.</summary>
+    Public Function FromDisplayToPhysical(ByVal p_Punkt As PointF) As PointF
+        Return New PointF(Me.PixelToMM(p_Punkt.X, m_OffsetXTemp_cm), Me.PixelToMM(p_Punkt.Y, m_OffsetYTemp_cm))
+    End Function
+
+    ''' <summary>True, wenn ein Modul die Flaeche (in mm) ueberdeckt.</summary>
+    Public Function HasModulOn(ByVal p_Rechteck_mm As Rectangle) As Boolean
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If New Rectangle(modul.PositionInMM, Size.Round(modul.sizeInMM)).IntersectsWith(p_Rechteck_mm) Then Return True
+        Next
+        Return False
+    End Function
+
+    Public Sub setModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+    End Sub
+
+    ''' <summary>Setzt die Auswahl des Moduls und zeichnet sein Bild neu.</summary>
+    Public Sub zeichneModulSelektiert(ByVal p_Modul As Controls.PVModul, ByVal p_Selektiert As Boolean)
+        p_Modul.Selektiert = p_Selektiert
+        p_Modul.updateImage()
+    End Sub
+
+    Public Function getDachmodulIstHochkant(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Function istHochformat(ByVal p_Modul As Controls.PVModul) As Boolean
+        Return p_Modul.Hochkant
+    End Function
+
+    Public Sub setzeSichtbarkeitContextMenuItem(ByVal p_Eintrag As MenuItem, ByVal p_Sichtbar As Boolean)
+        p_Eintrag.Visible = p_Sichtbar
+    End Sub
+
+    ''' <summary>Zeichnet den Bereich neu; ein leerer Bereich zeichnet die ganze Flaeche neu.</summary>
+    Public Sub InvalidateRectangle(ByVal p_Bereich As RectangleF)
+        If p_Bereich.IsEmpty Then
+            Me.Invalidate()
+        Else
+            Me.Invalidate(Rectangle.Round(p_Bereich))
+        End If
+    End Sub
+
+    ''' <summary>Aendert den Massstab um den Faktor: 1 / ScaleFactor stellt 1:1 her.</summary>
+    Public Sub zoomen(ByVal p_Faktor As Single)
+        Me.SetScale(Me.ScaleFactor * p_Faktor)
+    End Sub
+
+    ''' <summary>Das oberste sichtbare Element der Liste, dessen Flaeche den Punkt (Pixel) enthaelt.</summary>
+    Private Shared Function ElementAnPosition(Of T As Controls.Item)(ByVal p_Liste As IEnumerable(Of T), ByVal p_Position As Point) As T
+        If p_Liste Is Nothing Then Return Nothing
+        For Each element As T In p_Liste.Reverse()
+            If element.Visible AndAlso New Rectangle(element.Left, element.Top, element.Width, element.Height).Contains(p_Position) Then Return element
+        Next
+        Return Nothing
+    End Function
+
+    Public Function GetModulAtPosition(ByVal p_Position As Point) As Controls.PVModul
+        Return ElementAnPosition(Me.ListePVModule, p_Position)
+    End Function
+
+    Public Function GetDachobjektAtPosition(ByVal p_Position As Point) As Controls.Dachobjekt
+        Return ElementAnPosition(Me.ListeStoerObjekte, p_Position)
+    End Function
+
+    Public Function GetDachkonstruktionAtPosition(ByVal p_Position As Point) As Controls.Dachkonstruktion
+        Return ElementAnPosition(Me.ListeDachkonstruktion, p_Position)
+    End Function
+
+    Public Function GetDachhakenAtPosition(ByVal p_Position As Point) As Controls.RafterPoint
+        Return ElementAnPosition(Me.RafterPoints, p_Position)
+    End Function
+
+    Public Function GetDachpunktAtPosition(ByVal p_Position As Point) As Controls.Roofpoint
+        Return ElementAnPosition(Me.RoofpointsControls, p_Position)
+    End Function
+
+    Public Function GetSchieneAtPosition(ByVal p_Position As Point) As Controls.Rail
+        Return ElementAnPosition(Me.ListeSchienen, p_Position)
+    End Function
+
+    Public Function GetAnschlussDoseAtPosition(ByVal p_Position As Point) As Controls.AnschlussDosePVModul
+        Return ElementAnPosition(Me.listeAnschlussDosenPVModul, p_Position)
+    End Function
+
+    Public Function GetKabelPointAtPosition(ByVal p_Position As Point) As Controls.Kabel
+        Return ElementAnPosition(Me.listeKabel, p_Position)
+    End Function
+
+    Private m_ElementUnterMaus As Controls.Item
+
+    ''' <summary>Merkt sich das Element unter der Maus und zeigt mit dem Mauszeiger, ob eines darunter liegt.</summary>
+    Public Sub SetElementUnterMaus(ByVal p_Element As Controls.Item)
+        m_ElementUnterMaus = p_Element
+        Me.Cursor = If(p_Element Is Nothing, Cursors.Default, Cursors.Hand)
+    End Sub
+
+    Public Sub UpdateScreen(ByVal p_Dach As UserRoofComplete)
+        Me.Refresh()
+    End Sub
+
+    Public Sub AktualisiereRegionen()
+        Me.UpdateRegion()
+    End Sub
+
+    Public Sub AktualisiereAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub AktualisiereModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub KabelDarstellungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub Neuzeichnen()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub RedrawAll()
+        Me.Refresh()
+    End Sub
+
+    Public Sub RoofpointsAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateZeichnung()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichnungAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ZeichneModuleUndKabelNeu()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereKabelAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub aktualisiereModulAnzeige()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub refreshModule()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub redrawSelection()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ElementeAktualisieren()
+        Me.Invalidate()
+    End Sub
+
+
+
+    Public Sub ClearRoofShape()
+        If Me.RoofShape IsNot Nothing Then Me.RoofShape.Region = Nothing
+    End Sub
+
+    ''' <summary>True, wenn die Punkte ein geschlossenes Vieleck bilden, dessen Kanten sich nicht kreuzen.</summary>
+    Public Function IsClosedContourValid(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim n As Integer = p_Punkte.Length
+        For k As Integer = 0 To n - 1
+            Dim a1 As PointF = p_Punkte(k)
+            Dim a2 As PointF = p_Punkte((k + 1) Mod n)
+            For v As Integer = k + 1 To n - 1
+                Dim b1 As PointF = p_Punkte(v)
+                Dim b2 As PointF = p_Punkte((v + 1) Mod n)
+                If Me.isIntersect(a1.X, a1.Y, a2.X, a2.Y, b1.X, b1.Y, b2.X, b2.Y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    Public Function IsRoofPointShiftPossible(ByVal p_Punkte As PointF()) As Boolean
+        Return Me.IsClosedContourValid(p_Punkte)
+    End Function
+
+    ''' <summary>True bei mindestens drei Punkten, von denen keine zwei aufeinanderfolgenden gleich sind.</summary>
+    Public Function CheckRoofPoints(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        For i As Integer = 0 To p_Punkte.Length - 1
+            If p_Punkte(i) = p_Punkte((i + 1) Mod p_Punkte.Length) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>True, wenn das Vieleck eine Flaeche hat (Gausssche Flaechenformel ungleich 0).</summary>
+    Public Function CheckRoofSurface(ByVal p_Punkte As PointF()) As Boolean
+        If p_Punkte Is Nothing OrElse p_Punkte.Length < 3 Then Return False
+        Dim flaeche As Double = 0
+        For i As Integer = 0 To p_Punkte.Length - 1
+            Dim j As Integer = (i + 1) Mod p_Punkte.Length
+            flaeche += CDbl(p_Punkte(i).X) * p_Punkte(j).Y - CDbl(p_Punkte(j).X) * p_Punkte(i).Y
+        Next
+        Return System.Math.Abs(flaeche) / 2 > 0
+    End Function
+
+    Public Function IstDieseCoordinateInPolygon(ByVal p_Punkt As PointF) As Boolean
+        Return m_RoofRegion IsNot Nothing AndAlso m_RoofRegion.IsVisible(p_Punkt)
+    End Function
+
+    ''' <summary>Umriss des Daches aus den Dachpunkten.</summary>
+    Public Function GetDachPfad() As Drawing2D.GraphicsPath
+        Dim pfad As New Drawing2D.GraphicsPath()
+        If m_Points IsNot Nothing AndAlso m_Points.Length >= 3 Then pfad.AddPolygon(m_Points)
+        Return pfad
+    End Function
+
+    ''' <summary>Die Zeichenflaeche ohne die Region.</summary>
+    Public Function GetInvertRegion(ByVal p_Region As Region) As Region
+        Dim umkehrung As New Region(Me.ClientRectangle)
+        umkehrung.Exclude(p_Region)
+        Return umkehrung
+    End Function
+
+    ''' <summary>Von cm auf dem Dach in Pixel der Zeichnung: Massstab und Versatz.</summary>
+    Public Function GetTransformationsMatrix() As Drawing2D.Matrix
+        Return New Drawing2D.Matrix(Me.ScaleFactor, 0, 0, Me.ScaleFactor, m_OffsetXTemp_cm, m_OffsetYTemp_cm)
+    End Function
+
+    ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>
+    Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
+        Dim anteil As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min), 0.0F)
+        anteil = System.Math.Max(0.0F, System.Math.Min(1.0F, anteil))
+        Dim grau As Integer = CInt(64 + anteil * 128)
+        Return Color.FromArgb(128, grau, grau, grau)
+    End Function
+
+    Public Function KeineModuleVorhanden() As Boolean
+        Return m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0
+    End Function
+
+    Public Sub LoescheModule()
+        Me.DeleteAllModule()
+    End Sub
+
+    Public Sub PVmodulUnselectAll()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub RoofPointUnselectAll()
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Selected = False
+        Next
+    End Sub
+
+    Public Sub DachkonstruktionUnselectAll()
+        For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
+            dk.Selected = False
+        Next
+    End Sub
+
+    ''' <summary>Setzt den ausgewaehlten Dachpunkt an die Position (Pixel).</summary>
+    Public Sub SetRoofpointLocation(ByVal p_Position As PointF)
+        If m_SelectedRoofpointID >= 0 AndAlso m_SelectedRoofpointID < Me.RoofpointsControls.Count Then
+            Me.RoofpointsControls(m_SelectedRoofpointID).Location = Point.Round(p_Position)
+        End If
+    End Sub
+
+    ''' <summary>Entfernt den Dachpunkt mit dem Index aus dem Umriss.</summary>
+    Public Sub RemoveRoofPoint(ByVal p_Index As Integer)
+        If m_Points Is Nothing OrElse p_Index < 0 OrElse p_Index >= m_Points.Length Then Exit Sub
+        Dim punkte As New List(Of PointF)(m_Points)
+        punkte.RemoveAt(p_Index)
+        Me.Dacheckpunkte_cm = punkte.ToArray()
+    End Sub
+
+    Public Function RoofAufgewaehlt() As Boolean
+        Return Me.RoofpointSelected
+    End Function
+
+    Public Sub SetDisturbObjectSelected(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+    End Sub
+
+    Public Sub ShowUnselectedDisturbObject(ByVal p_Objekt As Controls.Dachobjekt, ByVal p_Ausgewaehlt As Boolean)
+        p_Objekt.Selected = p_Ausgewaehlt
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt die Module aus, deren Flaeche das Markierungsrechteck beruehrt.</summary>
+    Public Sub SelectElementsInMarkRectangle()
+        If m_MarkRectAngleF.IsEmpty Then Exit Sub
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If m_MarkRectAngleF.IntersectsWith(New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height)) Then
+                modul.Selektiert = True
+            End If
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateSelectionStatus()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub UpdateModulAuswahl()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ResetObjekteUnterMaus()
+        m_DachkonstruktionUnterMaus = Nothing
+        m_DachobjektUnterMaus = Nothing
+        m_ModulUnterMaus = Nothing
+        m_DachhakenUnterMaus = Nothing
+        m_DachpunktUnterMaus = Nothing
+        m_SchienenUnterMaus = Nothing
+        m_SparrenUnterMaus = Nothing
+        m_PfettenUnterMaus = Nothing
+        m_AnschlussDoseUnterMaus = Nothing
+        m_KabelUnterMaus = Nothing
+        Me.SetElementUnterMaus(Nothing)
+    End Sub
+
+    Public Function ModulfeldGleichModulgroesse(ByVal p_Groesse1 As SizeF, ByVal p_Groesse2 As SizeF) As Boolean
+        Return p_Groesse1 = p_Groesse2
+    End Function
+
+    ''' <summary>Abstand des Moduls zu seinen Nachbarn im Feld (mm).</summary>
+    Public Function ModulfeldDistanz(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
+
+    Public Function GetAbstand_mm(ByVal p_Modul As Controls.PVModul) As Size
+        Return p_Modul.Modulabstand
+    End Function
+
+
+    ''' <summary>Das Modul mit dem Namen.</summary>
+    Public Function getPVModulByName(ByVal p_Name As String) As Controls.PVModul
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If modul.Name = p_Name Then Return modul
+        Next
+        Return Nothing
+    End Function
+
+    Public Sub selectiereAllePVModules()
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            modul.Selektiert = True
+        Next
+        Me.Invalidate()
+    End Sub
+
+    Public Sub clearDachobject()
+        Me.ListeStoerObjekte.Clear()
+    End Sub
+
+    Public Sub clearVerschattung()
+        If m_arrSchatten IsNot Nothing Then m_arrSchatten.Clear()
+    End Sub
+
+    ''' <summary>Leert die Listen der Module, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
+    Public Sub clearLists()
+        Me.ListePVModule.Clear()
+        Me.ListeDachkonstruktion.Clear()
+        Me.listeQuerlattung.Clear()
+        Me.ListeSchienen.Clear()
+        Me.RafterPoints.Clear()
+        Me.ListeBuegel.Clear()
+        Me.ListeVerblechungen.Clear()
+        Me.listeAnschlussDosenPVModul.Clear()
+        Me.listeKabel.Clear()
+    End Sub
+
+    Public Function getAnzahlKabel() As Integer
+        Return Me.listeKabel.Count
+    End Function
+
+    Public Sub deleteKabel(ByVal p_Kabel As Controls.Kabel, ByVal p_NeuZeichnen As Boolean)
+        If p_Kabel Is Nothing Then Exit Sub
+        Me.listeKabel.Remove(p_Kabel)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub deleteSelectedKabel(ByVal p_NeuZeichnen As Boolean)
+        For Each kabel As Controls.Kabel In Me.getSelectedKabel()
+            Me.listeKabel.Remove(kabel)
+        Next
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    Public Sub fuegeAnschlussDoseZurSelektionHinzu(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        If Not listeSelectiereAnschlussDosen.Contains(p_Dose) Then listeSelectiereAnschlussDosen.Add(p_Dose)
+        p_Dose.Selected = True
+    End Sub
+
+    Public Sub entferneAnschlussDoseAusSelektion(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        listeSelectiereAnschlussDosen.Remove(p_Dose)
+        p_Dose.Selected = False
+    End Sub
+
+    Public Sub AnschlussDoseAusSelektionEntfernen(ByVal p_Dose As Controls.AnschlussDosePVModul)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+    End Sub
+
+    Public Sub deselectAnschlussDose(ByVal p_Dose As Controls.AnschlussDosePVModul, ByVal p_NeuZeichnen As Boolean)
+        Me.entferneAnschlussDoseAusSelektion(p_Dose)
+        If p_NeuZeichnen Then Me.Invalidate()
+    End Sub
+
+    ''' <summary>Pixel je cm der Zeichnung.</summary>
+    Public Function getPixelProsm_x() As Single
+        Return Me.ScaleFactor
+    End Function
+
+    ''' <summary>Strecke in Pixel als cm, auf eine Nachkommastelle gerundet.</summary>
+    Public Function cm_pro_Pixel(ByVal p_Pixel As Single) As Single
+        Return CSng(System.Math.Round(p_Pixel / Me.ScaleFactor, 1))
+    End Function
+
+
+    ''' <summary>Legt die Listen aller Elemente der Zeichnung leer an.</summary>
+    Public Sub ModuleLaden()
+        Me.init_Listen()
+        m_listeQuerlattung = New List(Of Controls.Dachkonstruktion)
+        m_ListeVerblechungen = New List(Of Controls.Verblechung)
+        m_ListeBuegel = New List(Of Controls.Buegel)
+        m_listeAnschlussDosenPVModul = New List(Of Controls.AnschlussDosePVModul)
+        m_listeKabel = New List(Of Controls.Kabel)
+        m_ListeVonZusammenhaengendeModulfelder = New List(Of List(Of Integer))
+        m_sortDicVerteilungStrangverschaltung = New SortedDictionary(Of String, List(Of Controls.PVModul))
+        listeSelectiereAnschlussDosen = New List(Of Controls.AnschlussDosePVModul)
+        listeModuleFuerMehrfachTauschVonModulenInStrangverschaltung = New List(Of Controls.PVModul)
+        listeWRundStrangNummerGetauschteModuleStrangverschaltung = New List(Of String)
+        m_listSelektiertePVModuleDieKopiertWerdenSollen = New List(Of Controls.PVModul)
+        m_listeStrangverschaltungWechelrichterBezeichnungen = New List(Of BezeichnungWechselrichterUndStrang)
+        m_listeStrangverschaltungStrangBezeichnungen = New List(Of BezeichnungWechselrichterUndStrang)
+    End Sub
+
+    ''' <summary>Baut das Kontextmenue des Daches; die Bildebenen, an denen es haengt, werden vorher angelegt.</summary>
+    Public Sub KontextmenueErstellen()
+        If Me.PictureBoxDach Is Nothing Then Me.init_pictureBoxen()
+        Me.init_ContextMenu()
+    End Sub
+
+    Public Sub SpracheSetzen()
+        Me.setLanguage()
+    End Sub
+
+    ''' <summary>Fuegt die Eintraege fuer Module, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
+    Public Sub MenueEintraegeHinzufuegen()
+        Me.BuildContextMenuModule(m_ContextMenu)
+        Me.BuildContextMenuAuswahl(m_ContextMenu)
+        Me.BuildContextMenuDachkonstruktion(m_ContextMenu)
+        Me.BuildContextMenuZoom(m_ContextMenu)
+        Me.BuildContextMenuVerlauf(m_ContextMenu)
+        Me.buildContextMenuStrangverschaltung()
+    End Sub
+
+    ''' <summary>Stil, Tooltip und Bildebenen der Zeichenflaeche.</summary>
+    Public Sub DachInitialisieren()
+        Me.init_Style()
+        Me.init_ToolTipp()
+        If Me.PictureBoxDach Is Nothing Then Me.init_pictureBoxen()
+    End Sub
+
+    ''' <summary>Das Kontextmenue des Daches.</summary>
+    Public ReadOnly Property DachKontextMenue As ContextMenu
+        Get
+            Return m_ContextMenu
+        End Get
+    End Property
+
+    Public ReadOnly Property DachKontextMenu As ContextMenu
+        Get
+            Return m_ContextMenu
+        End Get
+    End Property
+
+    Private Shared Function NeuerEintrag(ByVal p_Name As String) As Galnelio.Zeichnung.Controls.Menue.MenuItem
+        Dim eintrag As New Galnelio.Zeichnung.Controls.Menue.MenuItem()
+        eintrag.Name = p_Name
+        eintrag.Text = Galnelio.Sprache.Sprache.getText(p_Name)
+        Return eintrag
+    End Function
+
+    ''' <summary>
+    ''' Ansicht-Menue: Einteilung, Koordinaten, Raster und Ziegelraster ein- und ausblenden, dazu
+    ''' die Ebenen (Module, Gestellsystem, Seitenansicht, Strangverschaltung, Verkabelung).
+    ''' </summary>
+    Private Sub BuildContextMenuAnsicht(ByVal p_ContextMenu As ContextMenu)
+        ansichtItem = NeuerEintrag("ansichtItem")
+        showEinteilungItem = NeuerEintrag("showEinteilungItem")
+        hideEinteilungItem = NeuerEintrag("hideEinteilungItem")
+        showCoordinateItem = NeuerEintrag("showCoordinateItem")
+        HideCoordinateItem = NeuerEintrag("HideCoordinateItem")
+        showRasterItem = NeuerEintrag("showRasterItem")
+        hideRasterItem = NeuerEintrag("hideRasterItem")
+        showZiegelRasterItem = NeuerEintrag("showZiegelRasterItem")
+        hideZiegelRasterItem = NeuerEintrag("hideZiegelRasterItem")
+
+        AddHandler showEinteilungItem.Click, AddressOf Me.ShowEinteilung
+        AddHandler hideEinteilungItem.Click, AddressOf Me.HideEinteilung
+        AddHandler showCoordinateItem.Click, AddressOf Me.StartMessen
+        AddHandler HideCoordinateItem.Click, AddressOf Me.HideCoordinate
+        AddHandler showRasterItem.Click, AddressOf Me.ShowRaster
+        AddHandler hideRasterItem.Click, AddressOf Me.HideRaster
+        AddHandler showZiegelRasterItem.Click, AddressOf Me.ShowZiegelRaster
+        AddHandler hideZiegelRasterItem.Click, AddressOf Me.HideZiegelRaster
+
+        ansichtItem.MenuItems.Add(showEinteilungItem)
+        ansichtItem.MenuItems.Add(hideEinteilungItem)
+        ansichtItem.MenuItems.Add(showCoordinateItem)
+        ansichtItem.MenuItems.Add(HideCoordinateItem)
+        ansichtItem.MenuItems.Add(showRasterItem)
+        ansichtItem.MenuItems.Add(hideRasterItem)
+        ansichtItem.MenuItems.Add(showZiegelRasterItem)
+        ansichtItem.MenuItems.Add(hideZiegelRasterItem)
+
+        ebenenItem = NeuerEintrag("ebenenItem")
+        ansichtModulansichtItem = NeuerEintrag("ansichtModulansichtItem")
+        ansichtGesetellsystemItem = NeuerEintrag("ansichtGesetellsystemItem")
+        ansichtSeitenansichtItem = NeuerEintrag("ansichtSeitenansichtItem")
+        ansichtStrangverschaltungItem = NeuerEintrag("ansichtStrangverschaltungItem")
+        ansichtVerkabelungItem = NeuerEintrag("ansichtVerkabelungItem")
+
+        AddHandler ansichtModulansichtItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.ModulEbene
+        AddHandler ansichtGesetellsystemItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.GestellsystemEbene
+        AddHandler ansichtSeitenansichtItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.SeitenAnsicht
+        AddHandler ansichtStrangverschaltungItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.Strangverschaltung
+        AddHandler ansichtVerkabelungItem.Click, Sub(sender As Object, e As EventArgs) Me.DachModus = enumDachModus.StrangverschaltungVekabelungsEbene
+
+        ebenenItem.MenuItems.Add(ansichtModulansichtItem)
+        ebenenItem.MenuItems.Add(ansichtGesetellsystemItem)
+        ebenenItem.MenuItems.Add(ansichtSeitenansichtItem)
+        ebenenItem.MenuItems.Add(ansichtStrangverschaltungItem)
+        ebenenItem.MenuItems.Add(ansichtVerkabelungItem)
+        ansichtItem.MenuItems.Add(ebenenItem)
+
+        p_ContextMenu.MenuItems.Add(ansichtItem)
+    End Sub
+
+    ''' <summary>Eintraege zum Hinzufuegen und Loeschen eines Dachpunktes.</summary>
+    Private Sub BuildContextMenuPunkt(ByVal p_ContextMenu As ContextMenu)
+        Dim punktHinzufuegen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddRoofpointItem")
+        Dim punktLoeschen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeleteRoofpointItem")
+        AddHandler punktHinzufuegen.Click, AddressOf Me.AddRoofpointItem_Click
+        AddHandler punktLoeschen.Click, AddressOf Me.DeleteRoofpointItem_Click
+        p_ContextMenu.MenuItems.Add(punktHinzufuegen)
+        p_ContextMenu.MenuItems.Add(punktLoeschen)
+    End Sub
+
+    ''' <summary>Eintraege zum Abwaehlen und Loeschen der ausgewaehlten Dachobjekte.</summary>
+    Private Sub BuildContextMenuStörobjekt(ByVal p_ContextMenu As ContextMenu)
+        Dim abwaehlen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeselectDisturbObjectItem")
+        Dim loeschen As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("DeleteAllSelectedDisturbObjekts")
+        AddHandler abwaehlen.Click, AddressOf Me.DeselectDisturbObjectItem_Click
+        AddHandler loeschen.Click, AddressOf Me.DeleteAllSelectedDisturbObjekts_Click
+        p_ContextMenu.MenuItems.Add(abwaehlen)
+        p_ContextMenu.MenuItems.Add(loeschen)
+    End Sub
+
+
+    ''' <summary>True, wenn ein Dach mit mindestens drei Punkten und eine Modulgroesse fuer die Ausrichtung vorliegen.</summary>
+    Public Function PruefeModulPlatzierung(ByVal p_IstHochkant As Boolean, ByVal p_zeigeKeineMeldungenAn As Boolean) As Boolean
+        If m_Points Is Nothing OrElse m_Points.Length < 3 Then Return False
+        Dim groesse As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Return groesse.Width > 0 AndAlso groesse.Height > 0
+    End Function
+
+    ''' <summary>True, wenn fuer die Ausrichtung ein Modul mit Groesse ausgewaehlt ist.</summary>
+    Public Function PruefeModulAuswahl(ByVal p_IstHochkant As Boolean, ByVal p_zeigeKeineMeldungenAn As Boolean) As Boolean
+        Dim groesse As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Return groesse.Width > 0 AndAlso groesse.Height > 0
+    End Function
+
+    ''' <summary>Bereich (Pixel), in dem Module platziert werden: der vorgegebene Bereich oder die gueltige Dachflaeche.</summary>
+    Public Function ErmittlePlatzierungsbereich() As RectangleF
+        If Not Me.Bereich.IsEmpty Then Return Me.Bereich
+        Using grafik As Graphics = Me.CreateGraphics()
+            Return Me.GetRegionValidReal(0, False).GetBounds(grafik)
+        End Using
+    End Function
+
+    ''' <summary>Legt ein Modul der Ausrichtung an der Position (mm auf dem Dach) an, so wie AddModulFeld es tut.</summary>
+    Public Function ErzeugeModul(ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Decimal, ByVal p_Position_mm As Point, ByVal p_Ansicht As Object) As Controls.PVModul
+        Dim groesse_mm As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Dim groesse_px As New Size(CInt(groesse_mm.Width / 10 * Me.ScaleFactor), CInt(groesse_mm.Height / 10 * Me.ScaleFactor))
+        Dim modul As New Controls.PVModul(Me, groesse_px, New Controls.PVModul.delegateAddModulNachReferenzModul(AddressOf Me.AddModulNachReferenzModul), p_IstHochkant, -1, -1, -1, Nothing, -1, Me.m_ModulHoeheZ_m, 0, 0)
+        modul.Location = New Point(CInt(p_Position_mm.X / 10 * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(p_Position_mm.Y / 10 * Me.ScaleFactor + m_OffsetYTemp_cm))
+        modul.sizeInMM = groesse_mm
+        modul.locationInMM = p_Position_mm
+        modul.PositionInMM = p_Position_mm
+        Return modul
+    End Function
+
+    ''' <summary>
+    ''' True, wenn die Spalte frei ist, das Modul ganz in der gueltigen Flaeche liegt und kein
+    ''' anderes Modul an seiner Stelle liegt.
+    ''' </summary>
+    Public Function IstModulPlatzierbar(ByVal p_BereichInnerhalb As Boolean, ByVal p_SpalteFrei As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_DachRegion As Region, ByVal p_RegionValid As Region) As Boolean
+        If p_Modul Is Nothing OrElse Not p_SpalteFrei Then Return False
+        Dim flaeche As New Region(New Rectangle(p_Modul.Location, New Size(p_Modul.Width, p_Modul.Height)))
+        If p_RegionValid IsNot Nothing AndAlso Not Me.IsRegionInRegion(flaeche, p_RegionValid) Then Return False
+        Return Not Me.HasModulOn(New Rectangle(p_Modul.PositionInMM, Size.Round(p_Modul.sizeInMM)))
+    End Function
+
+    Public Sub VorbereitenModulplatzierung()
+        Me.UpdateRegion()
+    End Sub
+
+    Public Sub AbschliessenModulplatzierung()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub VerschattungAktualisieren(ByVal p_Zeichnungsgroesse As Object)
+        Me.Invalidate()
+    End Sub
+
+
+    ''' <summary>Das in einem Menue der Strangverschaltung ausgewaehlte Element.</summary>
+    Public Class ElementAuswahl
+        Public Property Ausgewaehlt As Object
+
+        Public Sub SetAuswahl(ByVal p_Element As Object)
+            Me.Ausgewaehlt = p_Element
+        End Sub
+    End Class
+
+    Public Property StrangverschaltungAnschlussDosenAuswahl As New ElementAuswahl()
+
+    Public Property StrangverschaltungKabelAuswahl As New ElementAuswahl()
+
+
+    ''' <summary>
+    ''' Legt die Dachpunkte neu an, wenn ihre Zahl nicht zu den Eckpunkten passt, und zeigt oder
+    ''' verbirgt sie.
+    ''' </summary>
+    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
+        If m_Points IsNot Nothing AndAlso Me.RoofpointsControls.Count <> m_Points.Length Then
+            m_RoofpointsControls.Clear()
+            For i As Integer = 0 To m_Points.Length - 1
+                Dim punkt As New Controls.Roofpoint()
+                punkt.ID = i
+                punkt.parentRoofElemente = Me
+                ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
+                punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
+                punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm))
+                Me.AddRoofPoint(punkt)
+            Next
+        End If
+        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
+            punkt.Visible = p_Sichtbar
+        Next
+        Me.RoofpointsSet = p_Sichtbar
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Die Bildebene des Daches, die auf den Umriss des Daches beschnitten wird.</summary>
+    Public ReadOnly Property RoofShape As Control
+        Get
+            Return Me.PictureBoxDach
+        End Get
+    End Property
+
+
+    Public Sub BeginUpdate()
+        Me.SuspendLayout()
+    End Sub
+
+    Public Sub EndUpdate()
+        Me.ResumeLayout()
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ClearModulSelection()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub selectionModuleAborted()
+        Me.DeselectAllSelectedModule()
+    End Sub
+
+    Public Sub resetAuswahl()
+        Me.auswahlAufheben()
+    End Sub
+
+    Public Sub unMarkAllPoints()
+        Me.RoofPointUnselectAll()
+    End Sub
+
+    Public Sub setzeMarkierung(ByVal p_Startpunkt As Point)
+        m_MarkStartpoint = p_Startpunkt
+    End Sub
+
+    Public Sub clearMarkingRect(ByVal p_Grafik As Graphics)
+        m_MarkRectAngleF = RectangleF.Empty
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Entfernt die ausgewaehlten Dachobjekte.</summary>
+    Public Sub LoescheSelektierteStoerobjekte()
+        Me.ListeStoerObjekte.RemoveAll(Function(objekt As Controls.Dachobjekt) objekt.Selected)
+        Me.UpdateRegion()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Verschiebt die ausgewaehlten Dachobjekte um den Versatz (Pixel).</summary>
+    Public Sub MoveSelectedPVDisturbObjects(ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            If objekt.Selected Then objekt.Location = New Point(CInt(objekt.Location.X + p_VersatzX), CInt(objekt.Location.Y + p_VersatzY))
+        Next
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Verschiebt den ausgewaehlten Dachpunkt um den Versatz (cm).</summary>
+    Public Sub selectedRoofIndexshiftStart(ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        If m_Points Is Nothing OrElse m_SelectedRoofpointID < 0 OrElse m_SelectedRoofpointID >= m_Points.Length Then Exit Sub
+        Dim punkt As PointF = m_Points(m_SelectedRoofpointID)
+        Me.MoveRoofpointTo(New PointF(punkt.X + p_VersatzX, punkt.Y + p_VersatzY), m_SelectedRoofpointID)
+    End Sub
+
+    ''' <summary>Waehlt die Module aus, die das Rechteck (Pixel) beruehrt; ohne Rechteck wird die Auswahl aufgehoben.</summary>
+    Public Sub selectModuls(Optional ByVal p1 As Object = Nothing, Optional ByVal p2 As Object = Nothing, Optional ByVal p3 As Object = Nothing)
+        If TypeOf p1 Is RectangleF AndAlso Not DirectCast(p1, RectangleF).IsEmpty Then
+            Dim bereich As RectangleF = DirectCast(p1, RectangleF)
+            For Each modul As Controls.PVModul In m_ListePVModule
+                modul.Selektiert = bereich.IntersectsWith(New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height))
+            Next
+        Else
+            Me.DeselectAllSelectedModule()
+        End If
+        Me.Invalidate()
+    End Sub
+
+    Public Sub ModulZeichnen(ByVal p_Modul As Controls.PVModul)
+        p_Modul.updateImage()
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt das Modul nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>
+    Public Sub naechstesModulSelektieren()
+        If m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0 Then Exit Sub
+        Dim index As Integer = m_ListePVModule.FindIndex(Function(modul As Controls.PVModul) modul.Selektiert)
+        For Each modul As Controls.PVModul In m_ListePVModule
+            modul.Selektiert = False
+        Next
+        m_ListePVModule((index + 1) Mod m_ListePVModule.Count).Selektiert = True
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Waehlt das Dachobjekt nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>
+    Public Sub naechstesElementSelektieren()
+        If Me.ListeStoerObjekte.Count = 0 Then Exit Sub
+        Dim index As Integer = Me.ListeStoerObjekte.FindIndex(Function(objekt As Controls.Dachobjekt) objekt.Selected)
+        For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
+            objekt.Selected = False
+        Next
+        Me.ListeStoerObjekte((index + 1) Mod Me.ListeStoerObjekte.Count).Selected = True
+        Me.Invalidate()
+    End Sub
+
+
+    Public Sub SetzeDachGeaendert(ByVal p_Geaendert As Boolean)
+        Me.Geaendert = p_Geaendert
+    End Sub
+
+    Public Sub SetRoofValid(ByVal p_Gueltig As Boolean)
+        roofValid = p_Gueltig
+    End Sub
+
+    ''' <summary>Fuellt die um den Versatz verschobene Region halbdurchsichtig in der Markierungsfarbe.</summary>
+    Public Sub DrawSelectedRegion(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        Me.FuelleVerschobeneRegion(p_Region, p_VersatzX, p_VersatzY, Color.FromArgb(96, m_penMarkierung.Color))
+    End Sub
+
+    ''' <summary>Zeichnet die Spur eines verschobenen Moduls: die um den Versatz verschobene Region halbdurchsichtig grau.</summary>
+    Public Sub DrawSpur(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        Me.FuelleVerschobeneRegion(p_Region, p_VersatzX, p_VersatzY, Color.FromArgb(96, Color.Gray))
+    End Sub
+
+    Private Sub FuelleVerschobeneRegion(ByVal p_Region As Region, ByVal p_VersatzX As Single, ByVal p_VersatzY As Single, ByVal p_Farbe As Color)
+        Dim verschoben As Region = p_Region.Clone()
+        verschoben.Translate(p_VersatzX, p_VersatzY)
+        Using grafik As Graphics = Me.CreateGraphics(), pinsel As New SolidBrush(p_Farbe)
+            grafik.FillRegion(pinsel, verschoben)
+        End Using
+    End Sub
+
+    ''' <summary>Zeichnet das Bild an der Stelle in die Grafik.</summary>
+    Public Sub keyControlGraphicsBoolean(ByVal p_Grafik As Graphics, ByVal p_Bild As Image, ByVal p_Position As Point)
+        If p_Bild IsNot Nothing Then p_Grafik.DrawImage(p_Bild, p_Position)
+    End Sub
+
+
+    ''' <summary>Meldet die neue Zahl der Module.</summary>
+    Public Sub UpdateModulAnzahl()
+        RaiseEvent eventModulAnzahlChanged(Me, EventArgs.Empty, Me.ListePVModule.Count, False)
+    End Sub
+
+    ''' <summary>Meldet die neue Zahl der Dachobjekte.</summary>
+    Public Sub UpdateDachobjektAuswahlControl()
+        RaiseEvent eventDachobjektAnzahlChanged(Me, EventArgs.Empty, Me.ListeStoerObjekte.Count)
+    End Sub
+
+End Class
