@@ -92,10 +92,6 @@ Partial Class PVModul
         m_PositionInMM = p_PositionInMM
     End Sub
 
-    Public Function ShiftTasteGedrueckt() As Boolean
-        Return Nothing
-    End Function
-
     Public Property IsModuleSelect As Boolean
 
     Public Property ParentGeneratorEinheit As Object
@@ -134,10 +130,6 @@ Partial Class PVModul
 
     Public Property colorBsp As Color
 
-    Public Function isStrangElement() As Boolean
-        Return Nothing
-    End Function
-
     Public Property colorStrangFirstPdf As Color
 
     Public Property bgColorStrangNotSet As System.Drawing.Brush
@@ -150,19 +142,6 @@ Partial Class PVModul
 
     Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
     End Sub
-
-    Public Property ImSichtbarenBereich As Boolean
-
-    Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
-        Return Nothing
-    End Function
-
-    Public Sub updateImageStrangverschaltung()
-    End Sub
-
-    Public Function NormiereWinkel(ByVal p1 As Double) As Double
-        Return Nothing
-    End Function
 
     Public Property SizeScaled As System.Drawing.SizeF
 
@@ -202,9 +181,6 @@ Partial Class PVModul
     Public Property RightBottom As Object
 
     Public Sub VerschattungAktualisieren()
-    End Sub
-
-    Public Sub ChangeControllable(ByVal p1 As Boolean)
     End Sub
 
     Public Property index As Integer
@@ -270,9 +246,6 @@ Partial Class PVModul
     Public Sub setContextMenuStrangverschaltung()
     End Sub
 
-    Public Sub changeColor()
-    End Sub
-
     Public Property siteLocation As Object
 
     Public Property ModulNr As Object
@@ -300,9 +273,6 @@ Partial Class PVModul
     Public Property positionXInPixel As Single
 
     Public Property positionYInPixel As Single
-
-    Public Sub Show()
-    End Sub
 
     Public Property MitVerschattung As Boolean
 
@@ -402,10 +372,6 @@ Partial Class PVModul
 
     Public Sub onClick()
     End Sub
-
-    Public Function getRegionRealOnRoof() As System.Drawing.Region
-        Return Nothing
-    End Function
 
     Public Property sizeInPixel As System.Drawing.SizeF
 
@@ -820,6 +786,69 @@ Partial Class PVModul
         Me.MPPTNummer = p_MPPTNummer
         Me.PositionInMM = New Point(p_PositionX_mm, Me.PositionInMM.Y)
         Me.Orientierung = p_Orientierung
+    End Sub
+
+    ''' <summary>Whether a shift key is held (read through WinForms, which Mono offers).</summary>
+    Public Function ShiftTasteGedrueckt() As Boolean
+        Return (Control.ModifierKeys And Keys.Shift) = Keys.Shift
+    End Function
+
+
+    ''' <summary>The angle brought into 0 .. 360 degrees, e.g. -30 gives 330 and 400 gives 40.</summary>
+    Public Function NormiereWinkel(ByVal p_Winkel_Grad As Double) As Double
+        Dim winkel As Double = p_Winkel_Grad Mod 360
+        If winkel < 0 Then winkel += 360
+        Return winkel
+    End Function
+
+
+    ''' <summary>
+    ''' Whether the module's place on the drawing (its location moved by p_Offset) overlaps the
+    ''' visible window.
+    ''' </summary>
+    Public Function IstImSichtbarenBereich(ByVal p_VisibleFenster As Rectangle, ByVal p_Offset As Point) As Boolean
+        Dim modul As New Rectangle(Me.Location.X + p_Offset.X, Me.Location.Y + p_Offset.Y, Math.Max(1, Me.Width), Math.Max(1, Me.Height))
+        Return p_VisibleFenster.IntersectsWith(modul)
+    End Function
+
+    ''' <summary>Whether the module lies in the visible part of its drawing (always, without a known window).</summary>
+    Public ReadOnly Property ImSichtbarenBereich As Boolean
+        Get
+            If Me.parentRoofElemente Is Nothing Then Return True
+            Return Me.IstImSichtbarenBereich(Me.parentRoofElemente.ClientRectangle, Point.Empty)
+        End Get
+    End Property
+
+
+    ''' <summary>Whether the module belongs to a string (it has a string number).</summary>
+    Public Function isStrangElement() As Boolean
+        Return Me.StrangNummerFortlaufend > -1
+    End Function
+
+
+    Public Function getRegionRealOnRoof() As Region
+        Return Me.ModulRegionReal
+    End Function
+
+
+    ' A changed string colour shows when the module draws its picture anew.
+
+    Public Sub changeColor()
+        Me.updateImage()
+    End Sub
+
+    Public Sub updateImageStrangverschaltung()
+        Me.updateImage()
+    End Sub
+
+
+    Public Sub ChangeControllable(ByVal p_Bedienbar As Boolean)
+        Me.Enabled = p_Bedienbar
+    End Sub
+
+
+    Public Sub Show()
+        Me.Visible = True
     End Sub
 
 End Class
