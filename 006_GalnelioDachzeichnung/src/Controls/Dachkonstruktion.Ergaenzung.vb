@@ -55,9 +55,6 @@ Partial Class Dachkonstruktion
 
     Public Property GetSizeFinDrawing As System.Drawing.SizeF
 
-    Public Sub SetSizeFinDrawing(ByVal p1 As System.Drawing.SizeF)
-    End Sub
-
     Public Property Achse_cm As Integer
 
     Public Property AusrichtungVertikal As Boolean
@@ -65,9 +62,6 @@ Partial Class Dachkonstruktion
     Public Property IsSelected As Boolean
 
     Public Property VertikaleDkAusrichtung As Boolean
-
-    Public Sub DachkonstruktionZeichnen()
-    End Sub
 
     Public Property Oben_cm As Object
 
@@ -78,9 +72,6 @@ Partial Class Dachkonstruktion
     Public Property GetAuskragungVorne_m As Single
 
     Public Property GetAuskragungLinks_cm As Single
-
-    Public Sub ReCreateGraphicsPath_inPixel_zurAenderungDerTitelzeileRelativZumVaterelement()
-    End Sub
 
     Public Sub updateLocation(ByVal p1 As Boolean)
     End Sub
@@ -112,6 +103,22 @@ Partial Class Dachkonstruktion
 
     Public Property Bearbeitbar As Boolean
 
+
+    ''' <summary>The element's size on the drawing (Size_cm).</summary>
+    Public Sub SetSizeFinDrawing(ByVal p_Size As SizeF)
+        Me.Size_cm = p_Size
+    End Sub
+
+
+    ' The element draws itself anew.
+
+    Public Sub DachkonstruktionZeichnen()
+        Me.updateImage()
+    End Sub
+
+    Public Sub ReCreateGraphicsPath_inPixel_zurAenderungDerTitelzeileRelativZumVaterelement()
+        Me.updateImage()
+    End Sub
 
 End Class
 

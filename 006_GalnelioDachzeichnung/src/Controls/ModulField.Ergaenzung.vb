@@ -36,10 +36,6 @@ Partial Class ModulField
 
     Public Property Ausrichtung As Object
 
-    Public Function IstGleich(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.ModulField) As Boolean
-        Return Nothing
-    End Function
-
     Public Property Wechselrichter As Object
 
     Public Property StringNummer As Object
@@ -68,6 +64,10 @@ Partial Class ModulField
 
     Public Sub Verschieben(ByVal p1 As Double)
     End Sub
+
+    Public Function IstGleich(ByVal p_Feld As ModulField) As Boolean
+        Return Me.Equal(p_Feld)
+    End Function
 
 End Class
 

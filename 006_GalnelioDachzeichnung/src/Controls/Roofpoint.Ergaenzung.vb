@@ -10,17 +10,12 @@ Partial Class Roofpoint
 
     Public Property RoofPointId As Integer
 
-    Public Property IsSelected As Boolean
-
     Public Sub UpdateInfo()
     End Sub
 
     Public Property getLocation As System.Drawing.Point
 
     Public Property IsMarked As Boolean
-
-    Public Sub Lock(ByVal p1 As Boolean)
-    End Sub
 
     Public Property gehoertZuSelectedRoofElement As Boolean
 
@@ -29,6 +24,21 @@ Partial Class Roofpoint
 
     Public Property SquareSide As Single
 
+
+    ''' <summary>A locked roof point cannot be moved or selected.</summary>
+    Public Sub Lock(ByVal p_Gesperrt As Boolean)
+        Me.Enabled = Not p_Gesperrt
+    End Sub
+
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
 
 End Class
 
