@@ -17,7 +17,15 @@ Partial Class Buegel
 
     Public Property Richtung As Object
 
-    Public Property Type As Object
+    ''' <summary>The kind of bracket (BuegelVariante).</summary>
+    Public Property Type As BuegelVariante
+        Get
+            Return Me.BuegelVariante
+        End Get
+        Set(ByVal value As BuegelVariante)
+            Me.BuegelVariante = value
+        End Set
+    End Property
 
 End Class
 

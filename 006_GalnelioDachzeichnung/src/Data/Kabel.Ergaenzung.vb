@@ -8,10 +8,6 @@ Partial Class Kabel
         MyBase.New()
     End Sub
 
-    Public Property AnlageArt As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
-
-    Public Property Form As Global.Galnelio.Dachzeichnung.enumFormDesKabels
-
     Public Property von As Object
 
     Public Property nach As Object
@@ -26,9 +22,38 @@ Partial Class Kabel
         End Get
     End Property
 
-    Public Property KabelTyp As Global.Galnelio.Dachzeichnung.enumAnlegeArtDesKabels
-
     Public Property GestecktVon As Global.Galnelio.Dachzeichnung.enumFormDesKabels
+
+    ''' <summary>The cable's form (FormDesKabels).</summary>
+    Public Property Form As enumFormDesKabels
+        Get
+            Return Me.FormDesKabels
+        End Get
+        Set(ByVal value As enumFormDesKabels)
+            Me.FormDesKabels = value
+        End Set
+    End Property
+
+
+    ' How the cable was laid (AnlegeArtDesKabels).
+
+    Public Property AnlageArt As enumAnlegeArtDesKabels
+        Get
+            Return Me.AnlegeArtDesKabels
+        End Get
+        Set(ByVal value As enumAnlegeArtDesKabels)
+            Me.AnlegeArtDesKabels = value
+        End Set
+    End Property
+
+    Public Property KabelTyp As enumAnlegeArtDesKabels
+        Get
+            Return Me.AnlegeArtDesKabels
+        End Get
+        Set(ByVal value As enumAnlegeArtDesKabels)
+            Me.AnlegeArtDesKabels = value
+        End Set
+    End Property
 
 End Class
 

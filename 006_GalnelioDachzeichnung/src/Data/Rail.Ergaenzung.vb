@@ -13,8 +13,6 @@ Partial Class Rail
         MyBase.New()
     End Sub
 
-    Public Property Art As Global.Galnelio.Dachzeichnung.enumArtDerSchiene
-
     Public Property typ As Object
 
     Public ReadOnly Property GetiId As Integer
@@ -29,9 +27,28 @@ Partial Class Rail
         End Get
     End Property
 
-    Public Property Size As Object
-
     Public Property SchienenPosition As Object
+
+    ''' <summary>The kind of rail (ArtDerSchiene).</summary>
+    Public Property Art As enumArtDerSchiene
+        Get
+            Return Me.ArtDerSchiene
+        End Get
+        Set(ByVal value As enumArtDerSchiene)
+            Me.ArtDerSchiene = value
+        End Set
+    End Property
+
+
+    ''' <summary>The rail's size (RailSize).</summary>
+    Public Property Size As SizeF
+        Get
+            Return Me.RailSize
+        End Get
+        Set(ByVal value As SizeF)
+            Me.RailSize = value
+        End Set
+    End Property
 
 End Class
 
