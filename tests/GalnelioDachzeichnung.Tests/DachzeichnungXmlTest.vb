@@ -91,4 +91,34 @@ Public Class DachzeichnungXmlTest
         Assert.Equal(55.2D, zeichnung.getFlacheBesetzbar_qm(), 3)
     End Sub
 
+    ' A connection box keeps its pole cables, position and size through the drawing's XML (the
+    ' loader lays the box out again from Location_m and Size).
+    <Fact>
+    Public Sub Anschlussdose_SpeichernUndLesen()
+        Dim dose As New AnschlussDosePVModul()
+        dose.ID = 5
+        dose.PlusPolIDKabel = 4
+        dose.MinusPolIDKabel = 7
+        dose.Location_m = New PointF(2.5F, 1.2F)
+        dose.Size = New SizeF(120, 80)
+
+        Dim text As New StringWriter()
+        Using writer As XmlWriter = XmlWriter.Create(text)
+            writer.WriteStartElement("AnschlussDosePVModul")
+            dose.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Dim gelesen As New AnschlussDosePVModul()
+        Using reader As XmlReader = XmlReader.Create(New StringReader(text.ToString()))
+            reader.MoveToContent()
+            gelesen.ReadXml(reader)
+        End Using
+
+        Assert.Equal(5, gelesen.ID)
+        Assert.Equal(4, gelesen.PlusPolIDKabel)
+        Assert.Equal(7, gelesen.MinusPolIDKabel)
+        Assert.Equal(New PointF(2.5F, 1.2F), gelesen.Location_m)
+        Assert.Equal(New SizeF(120, 80), gelesen.Size)
+    End Sub
+
 End Class
