@@ -53,13 +53,9 @@ Partial Class Dachkonstruktion
         Me.buildContextMenu()
     End Sub
 
-    Public Property GetSizeFinDrawing As System.Drawing.SizeF
-
     Public Property Achse_cm As Integer
 
     Public Property AusrichtungVertikal As Boolean
-
-    Public Property IsSelected As Boolean
 
     Public Property VertikaleDkAusrichtung As Boolean
 
@@ -119,6 +115,23 @@ Partial Class Dachkonstruktion
     Public Sub ReCreateGraphicsPath_inPixel_zurAenderungDerTitelzeileRelativZumVaterelement()
         Me.updateImage()
     End Sub
+
+    ' Values under the names the drawing uses; they are the item's own.
+
+    Public Property IsSelected As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
+
+    Public ReadOnly Property GetSizeFinDrawing As SizeF
+        Get
+            Return Me.Size_cm
+        End Get
+    End Property
 
 End Class
 

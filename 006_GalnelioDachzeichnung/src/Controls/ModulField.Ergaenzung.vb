@@ -8,10 +8,6 @@ Partial Class ModulField
 
     Public Property IstModulFeld As Boolean
 
-    Public Property Zeilenanzahl As Integer
-
-    Public Property Spaltenanzahl As Integer
-
     Public Property Getmiddlepoint_mm As Object
 
     Public Property IstAlt As Boolean
@@ -20,19 +16,9 @@ Partial Class ModulField
 
     Public Property Counter As Integer
 
-    Public Property Reihenanzahl As Integer
-
     Public Property Orientierung As Object
 
     Public Property Markiert As Boolean
-
-    Public Property Bezeichnung As Object
-
-    Public Property Spalten As Integer
-
-    Public Property Reihen As Integer
-
-    Public Property Abstand_mm As Object
 
     Public Property Ausrichtung As Object
 
@@ -68,6 +54,71 @@ Partial Class ModulField
     Public Function IstGleich(ByVal p_Feld As ModulField) As Boolean
         Return Me.Equal(p_Feld)
     End Function
+
+    ' Values under the names the drawing uses; they are the item's own.
+
+    Public Property Zeilenanzahl As Integer
+        Get
+            Return Me.ModuleUebereinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.ModuleUebereinander = value
+        End Set
+    End Property
+
+    Public Property Reihenanzahl As Integer
+        Get
+            Return Me.ModuleUebereinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.ModuleUebereinander = value
+        End Set
+    End Property
+
+    Public Property Reihen As Integer
+        Get
+            Return Me.ModuleUebereinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.ModuleUebereinander = value
+        End Set
+    End Property
+
+    Public Property Spaltenanzahl As Integer
+        Get
+            Return Me.ModuleNebeneinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.ModuleNebeneinander = value
+        End Set
+    End Property
+
+    Public Property Spalten As Integer
+        Get
+            Return Me.ModuleNebeneinander
+        End Get
+        Set(ByVal value As Integer)
+            Me.ModuleNebeneinander = value
+        End Set
+    End Property
+
+    Public Property Bezeichnung As String
+        Get
+            Return Me.FeldName
+        End Get
+        Set(ByVal value As String)
+            Me.FeldName = value
+        End Set
+    End Property
+
+    Public Property Abstand_mm As Size
+        Get
+            Return Me.ModulAbstand_mm
+        End Get
+        Set(ByVal value As Size)
+            Me.ModulAbstand_mm = value
+        End Set
+    End Property
 
 End Class
 

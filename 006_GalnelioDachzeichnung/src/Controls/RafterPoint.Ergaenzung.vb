@@ -22,8 +22,6 @@ Partial Class RafterPoint
         Me.buildContextMenu()
     End Sub
 
-    Public Property IstAusgewaehlt As Boolean
-
     Public Property typ As Object
 
     Public Sub SetiId(ByVal p_ID As Integer)
@@ -36,6 +34,17 @@ Partial Class RafterPoint
 
     Public Property ClipID As Object
 
+
+    ' Values under the names the drawing uses; they are the item's own.
+
+    Public Property IstAusgewaehlt As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
 
 End Class
 

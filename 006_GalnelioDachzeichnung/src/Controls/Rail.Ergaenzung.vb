@@ -30,8 +30,6 @@ Partial Class Rail
 
     Public Property XWerte As Object
 
-    Public Property IstAusgewaehlt As Boolean
-
     Public Property typ As Object
 
     Public Sub SetiId(ByVal p_ID As Integer)
@@ -42,6 +40,17 @@ Partial Class Rail
         Me.Selected = p_Selected
     End Sub
 
+
+    ' Values under the names the drawing uses; they are the item's own.
+
+    Public Property IstAusgewaehlt As Boolean
+        Get
+            Return Me.Selected
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Selected = value
+        End Set
+    End Property
 
 End Class
 

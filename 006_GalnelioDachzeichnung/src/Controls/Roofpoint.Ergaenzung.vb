@@ -8,8 +8,6 @@ Partial Class Roofpoint
 
     Public Property Status As Object
 
-    Public Property RoofPointId As Integer
-
     Public Sub UpdateInfo()
     End Sub
 
@@ -37,6 +35,17 @@ Partial Class Roofpoint
         End Get
         Set(ByVal value As Boolean)
             Me.Selected = value
+        End Set
+    End Property
+
+    ' Values under the names the drawing uses; they are the item's own.
+
+    Public Property RoofPointId As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
         End Set
     End Property
 
