@@ -23,11 +23,34 @@ Partial Class Dachobjekt
             Me.New(p_ID, p_Name, Nothing, p_Bild, p_BildAnzeigen, 0)
         End Sub
 
-    Public Property Position_m As System.Drawing.PointF
+    ' The obstacle's position is its lower left corner in m; setting it moves all corners.
 
-    Public Property StartPunktVonUntenLinks_m As System.Drawing.PointF
+    Public Property Position_m As PointF
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m()
+        End Get
+        Set(ByVal value As PointF)
+            Me.VerschiebeLinkeUntereEckeNach_m(value)
+        End Set
+    End Property
 
-    Public Property Position As System.Drawing.PointF
+    Public Property Position As PointF
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m()
+        End Get
+        Set(ByVal value As PointF)
+            Me.VerschiebeLinkeUntereEckeNach_m(value)
+        End Set
+    End Property
+
+    Public Property StartPunktVonUntenLinks_m As PointF
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m()
+        End Get
+        Set(ByVal value As PointF)
+            Me.VerschiebeLinkeUntereEckeNach_m(value)
+        End Set
+    End Property
 
 End Class
 

@@ -19,6 +19,23 @@ Partial Class Item
             New PointF(x(rechts_cm), y(oben_cm)), New PointF(x(links_cm), y(oben_cm))}
     End Function
 
+    ''' <summary>
+    ''' Moves all corners so the lower left one comes to p_Position_m (an item without corners
+    ''' gets that single point).
+    ''' </summary>
+    Protected Sub VerschiebeLinkeUntereEckeNach_m(ByVal p_Position_m As PointF)
+        If ListeEckpunkteVonLinksUnten_m Is Nothing OrElse ListeEckpunkteVonLinksUnten_m.Count = 0 Then
+            ListeEckpunkteVonLinksUnten_m = New System.Collections.Generic.List(Of PointF) From {p_Position_m}
+            Return
+        End If
+        Dim alt As PointF = getLinkeUntereEckeBezogenAufUntenLinks_m()
+        Dim dx As Single = p_Position_m.X - alt.X
+        Dim dy As Single = p_Position_m.Y - alt.Y
+        For k As Integer = 0 To ListeEckpunkteVonLinksUnten_m.Count - 1
+            ListeEckpunkteVonLinksUnten_m(k) = New PointF(ListeEckpunkteVonLinksUnten_m(k).X + dx, ListeEckpunkteVonLinksUnten_m(k).Y + dy)
+        Next
+    End Sub
+
 End Class
 
 End Namespace

@@ -16,8 +16,6 @@ Partial Class PVModul
     Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
     Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
 
-    Public Property IstModulVerschalten As Boolean
-
     ''' <summary>
     ''' Sets the module's string wiring (as the drawn module's setStrangverschaltung): colour,
     ''' string number, inverter, string number at the inverter, inverter number, position in the
@@ -36,15 +34,7 @@ Partial Class PVModul
         m_IstVerschaltet = p_StrangNummerFortlaufend > -1
     End Sub
 
-    Public Property WechselrichterNr As Integer
-
-    Public Property StrangNr As Integer
-
-    Public Property AnschlussdoseID As Integer
-
     Public Property getModulfeld As System.Drawing.Size
-
-    Public Property IstHochkant As Boolean
 
     Public Property Hersteller As Object
 
@@ -66,8 +56,6 @@ Partial Class PVModul
 
     Public Property ModulAussparungOben_cm As Object
 
-    Public Property Position_m As Object
-
     Public Property ModulAussparungLinksRechts_cm As Object
 
     Public Property PVModulID As Object
@@ -85,6 +73,62 @@ Partial Class PVModul
         Get
             Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m().Y
         End Get
+    End Property
+
+    ' The module's values under the names the drawing uses (its position is its lower left corner in m).
+
+    Public Property Position_m As PointF
+        Get
+            Return Me.getLinkeUntereEckeBezogenAufUntenLinks_m()
+        End Get
+        Set(ByVal value As PointF)
+            Me.VerschiebeLinkeUntereEckeNach_m(value)
+        End Set
+    End Property
+
+    Public Property IstModulVerschalten As Boolean
+        Get
+            Return Me.IstVerschaltet
+        End Get
+        Set(ByVal value As Boolean)
+            Me.IstVerschaltet = value
+        End Set
+    End Property
+
+    Public Property WechselrichterNr As Integer
+        Get
+            Return Me.WRNummer
+        End Get
+        Set(ByVal value As Integer)
+            Me.WRNummer = value
+        End Set
+    End Property
+
+    Public Property StrangNr As Integer
+        Get
+            Return Me.StrangNummerFortlaufend
+        End Get
+        Set(ByVal value As Integer)
+            Me.StrangNummerFortlaufend = value
+        End Set
+    End Property
+
+    Public Property AnschlussdoseID As Integer
+        Get
+            Return Me.IDAnschlussDose
+        End Get
+        Set(ByVal value As Integer)
+            Me.IDAnschlussDose = value
+        End Set
+    End Property
+
+    Public Property IstHochkant As Boolean
+        Get
+            Return Me.Hochkant
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Hochkant = value
+        End Set
     End Property
 
 End Class
