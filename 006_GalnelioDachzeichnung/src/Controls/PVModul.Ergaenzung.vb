@@ -326,9 +326,6 @@ Partial Class PVModul
 
     Public Property transparent As Boolean
 
-    Public Sub SetModulDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Boolean)
-    End Sub
-
     Public Property ReflectionOn As Object
 
     Public Property IntZusatzdaemmung As Object
@@ -849,6 +846,35 @@ Partial Class PVModul
 
     Public Sub Show()
         Me.Visible = True
+    End Sub
+
+    ' The module type's data as the drawing hands them over from the stored drawing.
+
+    Public Property Hersteller As String
+
+    Public Property Modulname As String
+
+    Public Property Leistung_Wp As Decimal
+
+    Public Property ModulLaenge_mm As Decimal
+
+    Public Property ModulBreite_mm As Decimal
+
+    Public Property Dicke_mm As Decimal
+
+    Public Property Modulbezeichnung As String
+
+    ''' <summary>Takes over the module type's data (maker, name, power, length, width, thickness, label).</summary>
+    Public Sub SetModulDaten(ByVal p_Hersteller As Object, ByVal p_Modulname As Object, ByVal p_Leistung_Wp As Object, ByVal p_Laenge_mm As Object, _
+                             ByVal p_Breite_mm As Object, ByVal p_Dicke_mm As Object, ByVal p_Modulbezeichnung As Object, ByVal p_Aktualisieren As Boolean)
+        Me.Hersteller = CStr(p_Hersteller)
+        Me.Modulname = CStr(p_Modulname)
+        If IsNumeric(p_Leistung_Wp) Then Me.Leistung_Wp = CDec(p_Leistung_Wp)
+        If IsNumeric(p_Laenge_mm) Then Me.ModulLaenge_mm = CDec(p_Laenge_mm)
+        If IsNumeric(p_Breite_mm) Then Me.ModulBreite_mm = CDec(p_Breite_mm)
+        If IsNumeric(p_Dicke_mm) Then Me.Dicke_mm = CDec(p_Dicke_mm)
+        Me.Modulbezeichnung = CStr(p_Modulbezeichnung)
+        If p_Aktualisieren Then Me.updateImage()
     End Sub
 
 End Class
