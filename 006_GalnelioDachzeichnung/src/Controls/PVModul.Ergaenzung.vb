@@ -111,12 +111,6 @@ Partial Class PVModul
     Public Sub CreateGraphics()
     End Sub
 
-    Public Sub ShowMenu()
-    End Sub
-
-    Public Sub OnSelectedChanged(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul, ByVal p2 As Boolean)
-    End Sub
-
     Public Property zeichnungsModulgroesse As Object
 
     Public Sub AddPVModul()
@@ -875,6 +869,17 @@ Partial Class PVModul
         If IsNumeric(p_Dicke_mm) Then Me.Dicke_mm = CDec(p_Dicke_mm)
         Me.Modulbezeichnung = CStr(p_Modulbezeichnung)
         If p_Aktualisieren Then Me.updateImage()
+    End Sub
+
+    ''' <summary>Sets the module's context menu for its current selection.</summary>
+    Public Sub ShowMenu()
+        Me.setContextMenuBySelctionChanged()
+    End Sub
+
+
+    ''' <summary>Tells the drawing that the module's selection changed (SelectionChanged).</summary>
+    Public Sub OnSelectedChanged(ByVal p_Modul As PVModul, ByVal p_Selected As Boolean)
+        Me.reisedasevent(p_Modul, p_Selected)
     End Sub
 
 End Class
