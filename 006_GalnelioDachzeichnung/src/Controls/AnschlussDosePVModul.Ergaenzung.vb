@@ -35,8 +35,6 @@ Partial Class AnschlussDosePVModul
 
     Public Property KabelelementMinus As Object
 
-    Public Property Mittelpunkt As Object
-
     Public Property PositionImRaster As Object
 
     Public Property AnschlussPunkt As System.Drawing.PointF
@@ -71,10 +69,6 @@ Partial Class AnschlussDosePVModul
 
     Public Property Tag As Object
 
-    Public Function getMittelpunkt() As Object
-        Return Nothing
-    End Function
-
     Public Function istRechts() As Boolean
         Return Nothing
     End Function
@@ -82,12 +76,6 @@ Partial Class AnschlussDosePVModul
     Public Function istLinks() As Boolean
         Return Nothing
     End Function
-
-    Public Sub setKabelID(ByVal p1 As Integer)
-    End Sub
-
-    Public Sub setBogenKabelID(ByVal p1 As Integer)
-    End Sub
 
     Public Property DosenGroesse As Object
 
@@ -130,8 +118,6 @@ Partial Class AnschlussDosePVModul
     Public Property IDErstesKabel As Integer
 
     Public Property IDZweitesKabel As Integer
-
-    Public Property MittelpunktInMM As Object
 
     Public Property IstBelegt As Boolean
 
@@ -311,6 +297,37 @@ Partial Class AnschlussDosePVModul
 
     ''' <summary>Position of the box in the order of the drawing's modules.</summary>
     Public Property Index As Integer
+
+    ' The middle of the box in mm (its position plus half its size).
+
+    Public Function getMittelpunkt() As PointF
+        Return New PointF(Me.PositionInMM.X + Me.sizeInMM.Width / 2, Me.PositionInMM.Y + Me.sizeInMM.Height / 2)
+    End Function
+
+    Public ReadOnly Property Mittelpunkt As Point
+        Get
+            Return Point.Round(Me.getMittelpunkt())
+        End Get
+    End Property
+
+    Public ReadOnly Property MittelpunktInMM As PointF
+        Get
+            Return Me.getMittelpunkt()
+        End Get
+    End Property
+
+
+    ''' <summary>Connects the box to the cable (the first cable at the box).</summary>
+    Public Sub setKabelID(ByVal p_KabelID As Integer)
+        Me.IDKabel = p_KabelID
+        Me.HatKabel = True
+    End Sub
+
+    ''' <summary>Connects the box to a bow cable (the second cable at the box).</summary>
+    Public Sub setBogenKabelID(ByVal p_KabelID As Integer)
+        Me.IDKabel2 = p_KabelID
+        Me.hatKabel2 = True
+    End Sub
 
 End Class
 
