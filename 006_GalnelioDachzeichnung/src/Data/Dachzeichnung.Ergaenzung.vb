@@ -59,8 +59,6 @@ Partial Class Dachzeichnung
         End Using
     End Sub
 
-    Public Property Hoehe_m As Object
-
     Public Property AusrichtungIgnorieren As Boolean
 
     Public Property Dachgroesse As Object
@@ -211,6 +209,16 @@ Partial Class Dachzeichnung
     Public Property pvConfig As Object
 
     Public Property istBlechdach As Boolean
+
+    ''' <summary>The drawing's height in m (Hoehe_mm / 1000).</summary>
+    Public Property Hoehe_m As Decimal
+        Get
+            Return CDec(Me.Hoehe_mm) / 1000D
+        End Get
+        Set(ByVal value As Decimal)
+            Me.Hoehe_mm = CInt(value * 1000D)
+        End Set
+    End Property
 
 End Class
 
