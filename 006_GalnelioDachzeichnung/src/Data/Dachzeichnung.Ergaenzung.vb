@@ -70,8 +70,6 @@ Partial Class Dachzeichnung
         Return Me.ListePVModule IsNot Nothing AndAlso Me.ListePVModule.Count > 0
     End Function
 
-    Public Property ModulNeigung_Grad As Object
-
     Public Property BaseModulAbmessung_m As SizeF
 
     Public Property RandLinks As Object
@@ -218,6 +216,13 @@ Partial Class Dachzeichnung
         Set(ByVal value As Decimal)
             Me.Hoehe_mm = CInt(value * 1000D)
         End Set
+    End Property
+
+    ''' <summary>The modules' own tilt in degrees (getModulNeigung_grad(True)).</summary>
+    Public ReadOnly Property ModulNeigung_Grad As Integer
+        Get
+            Return Me.getModulNeigung_grad(True)
+        End Get
     End Property
 
 End Class
