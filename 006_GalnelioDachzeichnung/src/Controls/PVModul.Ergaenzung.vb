@@ -134,13 +134,7 @@ Partial Class PVModul
 
     Public Property colorStrangNotSet As System.Drawing.Color
 
-    Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
-    End Sub
-
     Public Property SizeScaled As System.Drawing.SizeF
-
-    Public Sub setzeContextMenu(ByVal p1 As System.Windows.Forms.ContextMenu)
-    End Sub
 
     Public Property Info As Object
 
@@ -174,9 +168,6 @@ Partial Class PVModul
 
     Public Property RightBottom As Object
 
-    Public Sub VerschattungAktualisieren()
-    End Sub
-
     Public Property index As Integer
 
     Public Property GeneratorEinheit As Object
@@ -190,9 +181,6 @@ Partial Class PVModul
     Public Property PositionImRaster As Object
 
     Public Sub AddQuerlattung(ByVal p1 As Object)
-    End Sub
-
-    Public Sub UpdateModul(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point)
     End Sub
 
     Public Property Position As Object
@@ -236,9 +224,6 @@ Partial Class PVModul
     Public Property Raumposition_Ursprung As Object
 
     Public Property Ausrichtung As Integer
-
-    Public Sub setContextMenuStrangverschaltung()
-    End Sub
 
     Public Property siteLocation As Object
 
@@ -880,6 +865,34 @@ Partial Class PVModul
     ''' <summary>Tells the drawing that the module's selection changed (SelectionChanged).</summary>
     Public Sub OnSelectedChanged(ByVal p_Modul As PVModul, ByVal p_Selected As Boolean)
         Me.reisedasevent(p_Modul, p_Selected)
+    End Sub
+
+    ''' <summary>Redraws the module when it lies in the visible window (updateImage).</summary>
+    Public Sub UpdateModul(ByVal p_VisibleFenster As Rectangle, ByVal p_Offset As Point)
+        Me.updateImage(p_VisibleFenster, p_Offset)
+    End Sub
+
+
+    Public Sub setzeContextMenu(ByVal p_Menu As ContextMenu)
+        Me.ContextMenu = p_Menu
+    End Sub
+
+
+    ''' <summary>Shows the given picture as the module's image.</summary>
+    Public Sub drawPicture(ByVal p_Bild As Bitmap)
+        Me.setImage(p_Bild)
+    End Sub
+
+
+    ''' <summary>Sets the module's context menu (in string-wiring mode the drawing's own menu).</summary>
+    Public Sub setContextMenuStrangverschaltung()
+        Me.setContextMenuBySelctionChanged()
+    End Sub
+
+
+    ''' <summary>Redraws the module so a new shading shows.</summary>
+    Public Sub VerschattungAktualisieren()
+        Me.updateImage()
     End Sub
 
 End Class
