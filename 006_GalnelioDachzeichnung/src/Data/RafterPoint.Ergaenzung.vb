@@ -27,9 +27,26 @@ Partial Class RafterPoint
         End Get
     End Property
 
-    Public Property IdHorizontal As Integer
 
+    ''' <summary>ID of the rafter (vertical) the hook sits on (RafterId).</summary>
     Public Property IdVertikal As Integer
+        Get
+            Return Me.RafterId
+        End Get
+        Set(ByVal value As Integer)
+            Me.RafterId = value
+        End Set
+    End Property
+
+    ''' <summary>ID of the purlin (horizontal) the hook sits on (RoofbeamId).</summary>
+    Public Property IdHorizontal As Integer
+        Get
+            Return Me.RoofbeamId
+        End Get
+        Set(ByVal value As Integer)
+            Me.RoofbeamId = value
+        End Set
+    End Property
 
 End Class
 
