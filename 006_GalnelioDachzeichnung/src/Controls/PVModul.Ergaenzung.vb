@@ -92,10 +92,6 @@ Partial Class PVModul
         m_PositionInMM = p_PositionInMM
     End Sub
 
-    Public Function ShiftTasteGedrueckt() As Boolean
-        Return Nothing
-    End Function
-
     Public Property IsModuleSelect As Boolean
 
     Public Property ParentGeneratorEinheit As Object
@@ -115,12 +111,6 @@ Partial Class PVModul
     Public Sub CreateGraphics()
     End Sub
 
-    Public Sub ShowMenu()
-    End Sub
-
-    Public Sub OnSelectedChanged(ByVal p1 As Global.Galnelio.Dachzeichnung.Controls.PVModul, ByVal p2 As Boolean)
-    End Sub
-
     Public Property zeichnungsModulgroesse As Object
 
     Public Sub AddPVModul()
@@ -134,10 +124,6 @@ Partial Class PVModul
 
     Public Property colorBsp As Color
 
-    Public Function isStrangElement() As Boolean
-        Return Nothing
-    End Function
-
     Public Property colorStrangFirstPdf As Color
 
     Public Property bgColorStrangNotSet As System.Drawing.Brush
@@ -148,26 +134,7 @@ Partial Class PVModul
 
     Public Property colorStrangNotSet As System.Drawing.Color
 
-    Public Sub drawPicture(ByVal p1 As System.Drawing.Bitmap)
-    End Sub
-
-    Public Property ImSichtbarenBereich As Boolean
-
-    Public Function IstImSichtbarenBereich(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point) As Boolean
-        Return Nothing
-    End Function
-
-    Public Sub updateImageStrangverschaltung()
-    End Sub
-
-    Public Function NormiereWinkel(ByVal p1 As Double) As Double
-        Return Nothing
-    End Function
-
     Public Property SizeScaled As System.Drawing.SizeF
-
-    Public Sub setzeContextMenu(ByVal p1 As System.Windows.Forms.ContextMenu)
-    End Sub
 
     Public Property Info As Object
 
@@ -201,12 +168,6 @@ Partial Class PVModul
 
     Public Property RightBottom As Object
 
-    Public Sub VerschattungAktualisieren()
-    End Sub
-
-    Public Sub ChangeControllable(ByVal p1 As Boolean)
-    End Sub
-
     Public Property index As Integer
 
     Public Property GeneratorEinheit As Object
@@ -220,9 +181,6 @@ Partial Class PVModul
     Public Property PositionImRaster As Object
 
     Public Sub AddQuerlattung(ByVal p1 As Object)
-    End Sub
-
-    Public Sub UpdateModul(ByVal p1 As System.Drawing.Rectangle, ByVal p2 As System.Drawing.Point)
     End Sub
 
     Public Property Position As Object
@@ -267,12 +225,6 @@ Partial Class PVModul
 
     Public Property Ausrichtung As Integer
 
-    Public Sub setContextMenuStrangverschaltung()
-    End Sub
-
-    Public Sub changeColor()
-    End Sub
-
     Public Property siteLocation As Object
 
     Public Property ModulNr As Object
@@ -300,9 +252,6 @@ Partial Class PVModul
     Public Property positionXInPixel As Single
 
     Public Property positionYInPixel As Single
-
-    Public Sub Show()
-    End Sub
 
     Public Property MitVerschattung As Boolean
 
@@ -356,9 +305,6 @@ Partial Class PVModul
 
     Public Property transparent As Boolean
 
-    Public Sub SetModulDaten(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Boolean)
-    End Sub
-
     Public Property ReflectionOn As Object
 
     Public Property IntZusatzdaemmung As Object
@@ -402,10 +348,6 @@ Partial Class PVModul
 
     Public Sub onClick()
     End Sub
-
-    Public Function getRegionRealOnRoof() As System.Drawing.Region
-        Return Nothing
-    End Function
 
     Public Property sizeInPixel As System.Drawing.SizeF
 
@@ -820,6 +762,137 @@ Partial Class PVModul
         Me.MPPTNummer = p_MPPTNummer
         Me.PositionInMM = New Point(p_PositionX_mm, Me.PositionInMM.Y)
         Me.Orientierung = p_Orientierung
+    End Sub
+
+    ''' <summary>Whether a shift key is held (read through WinForms, which Mono offers).</summary>
+    Public Function ShiftTasteGedrueckt() As Boolean
+        Return (Control.ModifierKeys And Keys.Shift) = Keys.Shift
+    End Function
+
+
+    ''' <summary>The angle brought into 0 .. 360 degrees, e.g. -30 gives 330 and 400 gives 40.</summary>
+    Public Function NormiereWinkel(ByVal p_Winkel_Grad As Double) As Double
+        Dim winkel As Double = p_Winkel_Grad Mod 360
+        If winkel < 0 Then winkel += 360
+        Return winkel
+    End Function
+
+
+    ''' <summary>
+    ''' Whether the module's place on the drawing (its location moved by p_Offset) overlaps the
+    ''' visible window.
+    ''' </summary>
+    Public Function IstImSichtbarenBereich(ByVal p_VisibleFenster As Rectangle, ByVal p_Offset As Point) As Boolean
+        Dim modul As New Rectangle(Me.Location.X + p_Offset.X, Me.Location.Y + p_Offset.Y, Math.Max(1, Me.Width), Math.Max(1, Me.Height))
+        Return p_VisibleFenster.IntersectsWith(modul)
+    End Function
+
+    ''' <summary>Whether the module lies in the visible part of its drawing (always, without a known window).</summary>
+    Public ReadOnly Property ImSichtbarenBereich As Boolean
+        Get
+            If Me.parentRoofElemente Is Nothing Then Return True
+            Return Me.IstImSichtbarenBereich(Me.parentRoofElemente.ClientRectangle, Point.Empty)
+        End Get
+    End Property
+
+
+    ''' <summary>Whether the module belongs to a string (it has a string number).</summary>
+    Public Function isStrangElement() As Boolean
+        Return Me.StrangNummerFortlaufend > -1
+    End Function
+
+
+    Public Function getRegionRealOnRoof() As Region
+        Return Me.ModulRegionReal
+    End Function
+
+
+    ' A changed string colour shows when the module draws its picture anew.
+
+    Public Sub changeColor()
+        Me.updateImage()
+    End Sub
+
+    Public Sub updateImageStrangverschaltung()
+        Me.updateImage()
+    End Sub
+
+
+    Public Sub ChangeControllable(ByVal p_Bedienbar As Boolean)
+        Me.Enabled = p_Bedienbar
+    End Sub
+
+
+    Public Sub Show()
+        Me.Visible = True
+    End Sub
+
+    ' The module type's data as the drawing hands them over from the stored drawing.
+
+    Public Property Hersteller As String
+
+    Public Property Modulname As String
+
+    Public Property Leistung_Wp As Decimal
+
+    Public Property ModulLaenge_mm As Decimal
+
+    Public Property ModulBreite_mm As Decimal
+
+    Public Property Dicke_mm As Decimal
+
+    Public Property Modulbezeichnung As String
+
+    ''' <summary>Takes over the module type's data (maker, name, power, length, width, thickness, label).</summary>
+    Public Sub SetModulDaten(ByVal p_Hersteller As Object, ByVal p_Modulname As Object, ByVal p_Leistung_Wp As Object, ByVal p_Laenge_mm As Object, _
+                             ByVal p_Breite_mm As Object, ByVal p_Dicke_mm As Object, ByVal p_Modulbezeichnung As Object, ByVal p_Aktualisieren As Boolean)
+        Me.Hersteller = CStr(p_Hersteller)
+        Me.Modulname = CStr(p_Modulname)
+        If IsNumeric(p_Leistung_Wp) Then Me.Leistung_Wp = CDec(p_Leistung_Wp)
+        If IsNumeric(p_Laenge_mm) Then Me.ModulLaenge_mm = CDec(p_Laenge_mm)
+        If IsNumeric(p_Breite_mm) Then Me.ModulBreite_mm = CDec(p_Breite_mm)
+        If IsNumeric(p_Dicke_mm) Then Me.Dicke_mm = CDec(p_Dicke_mm)
+        Me.Modulbezeichnung = CStr(p_Modulbezeichnung)
+        If p_Aktualisieren Then Me.updateImage()
+    End Sub
+
+    ''' <summary>Sets the module's context menu for its current selection.</summary>
+    Public Sub ShowMenu()
+        Me.setContextMenuBySelctionChanged()
+    End Sub
+
+
+    ''' <summary>Tells the drawing that the module's selection changed (SelectionChanged).</summary>
+    Public Sub OnSelectedChanged(ByVal p_Modul As PVModul, ByVal p_Selected As Boolean)
+        Me.reisedasevent(p_Modul, p_Selected)
+    End Sub
+
+    ''' <summary>Redraws the module when it lies in the visible window (updateImage).</summary>
+    Public Sub UpdateModul(ByVal p_VisibleFenster As Rectangle, ByVal p_Offset As Point)
+        Me.updateImage(p_VisibleFenster, p_Offset)
+    End Sub
+
+
+    Public Sub setzeContextMenu(ByVal p_Menu As ContextMenu)
+        Me.ContextMenu = p_Menu
+    End Sub
+
+
+    ''' <summary>Shows the given picture as the module's image.</summary>
+    Public Sub drawPicture(ByVal p_Bild As Bitmap)
+        Me.setImage(p_Bild)
+    End Sub
+
+
+    ''' <summary>Sets the module's context menu (in string-wiring mode the drawing's own menu).</summary>
+    Public Sub setContextMenuStrangverschaltung()
+        Me.setContextMenuBySelctionChanged()
+    End Sub
+
+
+    ''' <summary>Redraws the module so a new shading shows.</summary>
+    Public Sub VerschattungAktualisieren()
+        Me.updateImage()
     End Sub
 
 End Class
