@@ -168,7 +168,7 @@ Namespace Galnelio.Stueckliste
 
                 If ArtType Is Nothing AndAlso Element.Contains("Schiene") Then
 
-                    ArtType = GetType(Schiene)
+                    ArtType = GetType(Global.PVscout.Artikel.Schiene)
 
                 End If
 
