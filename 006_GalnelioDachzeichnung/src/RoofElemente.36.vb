@@ -44,7 +44,7 @@ Partial Public Class RoofElemente
         If m_ListePVModule IsNot Nothing Then
             ' Deselects only when every module is selected. A partial selection selects all. An
             ' empty list takes the deselect path, which does nothing.
-            If getSelectedModulCount() = m_ListePVModule.Count Then
+            If getAnzahlSelectedPVModule() = m_ListePVModule.Count Then
                 Me.DisableAllModule()
             Else
                 Me.EnableAllModule()
@@ -63,7 +63,7 @@ Partial Public Class RoofElemente
 
         Me.BeginUpdate()
 
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return False
         End If
 
@@ -162,7 +162,7 @@ Partial Public Class RoofElemente
     ''' Löscht die selektierten Module bzw. alle vorhandenen Module
     ''' </summary>
     Public Sub DeleteSelectedModulOrAllModul()
-        If Me.istGesperrt Then
+        If Me.gesperrt Then
             Return
         End If
 
@@ -172,12 +172,12 @@ Partial Public Class RoofElemente
         ' only when none is selected, e.g. 5 modules, none selected, gives an empty list.
         For i = m_ListePVModule.Count - 1 To 0 Step -1
             If m_ListePVModule(i).isActiveModul Then
-                Me.DeleteSelectedModule()
+                Me.DeleteAllSelectedModule()
                 Return
             End If
         Next
 
-        Me.DeleteAllModules()
+        Me.DeleteAllModule()
     End Sub
 
 

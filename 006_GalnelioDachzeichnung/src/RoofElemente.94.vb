@@ -35,7 +35,7 @@ Partial Public Class RoofElemente
         For Each loeschKabel As Controls.Kabel In zuLoeschendeKabel
             ' Connection sockets still naming the removed cable are reset to -1, so no socket
             ' keeps pointing at a cable that is gone.
-            For Each dose As AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+            For Each dose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
                 If dose.KabelIDEingang = loeschKabel.KabelID Then
                     dose.KabelIDEingang = -1
                 End If
@@ -295,7 +295,7 @@ Partial Public Class RoofElemente
 
     Public Sub SpeichereDachDaten()
         Dim dachDaten As Data.Dachzeichnung = New Data.Dachzeichnung()
-        dachDaten = CType(Me.getDachzeichnungDaten(dachDaten, True, False), Data.Dachzeichnung)
+        dachDaten = CType(Me.toDatenDachzeichnung(dachDaten, True, False), Data.Dachzeichnung)
         If dachDaten IsNot Nothing Then
             ' A copy is passed so later edits to the drawing cannot change the saved snapshot.
             ' Nothing is raised when no data comes back.

@@ -109,7 +109,7 @@ Partial Public Class RoofElemente
         End If
         Dim tmp_primaryKeysOfShadows As New List(Of String)
         For Each iSh As IShady In tmp_shadows
-            tmp_primaryKeysOfShadows.Add(iSh.getIShadyID)
+            tmp_primaryKeysOfShadows.Add(iSh.getShadyID)
         Next
         Dim i As Integer
         ' The loop runs backwards so RemoveAt does not shift entries that have not been checked
@@ -353,7 +353,7 @@ Partial Public Class RoofElemente
         'wird als zoomoriginpoint benutzt, bestimmt welcher Punkt des Pictureboxes an immer gleicher Stellen (negativer Stelle im origin) bleibt
         tmp_matrixStartAtOriginLU.Translate(Me.Width / 2.0! + Me.ZoomHandVerschiebung.X, Me.Width / 2.0! + Me.ZoomHandVerschiebung.Y)
         'Zoom einbauen in wert, da schon in mm und nicht Pixel
-        tmp_matrixStartAtOriginLU.Scale(Me.MPPScale_PixelPerCM / Me.parentRoof.MPPScale_PixelPerCM, Me.MPPScale_PixelPerCM / Me.parentRoof.MPPScale_PixelPerCM)
+        tmp_matrixStartAtOriginLU.Scale(Me.ScaleFactor / Me.parentRoof.ScaleFactor, Me.ScaleFactor / Me.parentRoof.ScaleFactor)
         'ganzes Koord-System an 0/0 spiegeln
         tmp_matrixStartAtOriginLU.Scale(1.0, -1.0)
 

@@ -3,10 +3,11 @@ Namespace My.Resources
     Partial Friend Module Resources
 
         ''' <summary>
-        ''' Verdeckter Textzugriff über eine Nummer; gibt die Nummer als Text zurück und entschlüsselt nichts.
+        ''' Steht für die Suche der verborgenen Texte nach Nummer; es wird nichts entschlüsselt, die
+        ''' Nummer wird als Text zurückgegeben.
         ''' </summary>
-        Friend Function getValue(ByVal p_Index As Integer) As String
-            Return p_Index.ToString()
+        Friend Function getValue(ByVal p_Nummer As Integer) As String
+            Return CStr(p_Nummer)
         End Function
 
     End Module
