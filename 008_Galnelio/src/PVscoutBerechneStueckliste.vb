@@ -92,13 +92,13 @@ Public Class PVscoutBerechneStueckliste
                 ' roof rather than under -1.
                 p_DachId = Dach.ID
 
-                Dim PVModul As PVModul
+                Dim PVModul As Galnelio.Artikel.PVModul
                 ' Without a PVModul on the roof, a default instance supplies the frame and the
                 ' power.
-                If TypeOf Dach.PVModul Is PVModul Then
-                    PVModul = DirectCast(Dach.PVModul, PVModul)
+                If TypeOf Dach.PVModul Is Galnelio.Artikel.PVModul Then
+                    PVModul = DirectCast(Dach.PVModul, Galnelio.Artikel.PVModul)
                 Else
-                    PVModul = New PVModul
+                    PVModul = New Galnelio.Artikel.PVModul
                 End If
 
 
@@ -114,7 +114,7 @@ Public Class PVscoutBerechneStueckliste
                         If Dach.getAnzahlModuleUnVerschaltet() > 0 Then
 
                             'blindmodule
-                            Dim BlindModul As PVModul = getCisBlindmodul(PVModul.ModulRahmen)
+                            Dim BlindModul As Galnelio.Artikel.PVModul = getCisBlindmodul(PVModul.ModulRahmen)
 
                             ' If no dummy module exists for this frame, the unconnected modules
                             ' are left out.
@@ -143,11 +143,11 @@ Public Class PVscoutBerechneStueckliste
             ' An unknown roof ID leaves the result Nothing.
             If Dach IsNot Nothing Then
 
-                Dim PVModul As PVModul
-                If TypeOf Dach.PVModul Is PVModul Then
-                    PVModul = DirectCast(Dach.PVModul, PVModul)
+                Dim PVModul As Galnelio.Artikel.PVModul
+                If TypeOf Dach.PVModul Is Galnelio.Artikel.PVModul Then
+                    PVModul = DirectCast(Dach.PVModul, Galnelio.Artikel.PVModul)
                 Else
-                    PVModul = New PVModul
+                    PVModul = New Galnelio.Artikel.PVModul
                 End If
 
 
@@ -160,7 +160,7 @@ Public Class PVscoutBerechneStueckliste
                         If Dach.getAnzahlModuleUnVerschaltet() > 0 Then
 
                             'blindmodule
-                            Dim BlindModul As PVModul = getCisBlindmodul(PVModul.ModulRahmen)
+                            Dim BlindModul As Galnelio.Artikel.PVModul = getCisBlindmodul(PVModul.ModulRahmen)
 
                             If BlindModul IsNot Nothing Then
 
