@@ -48,6 +48,23 @@ Namespace Galnelio.Artikel
                 m_Berechnungssystem = p_PvSpeicher.m_Berechnungssystem
                 m_KombinierbareWechselrichterHersteller = New List(Of String)(p_PvSpeicher.m_KombinierbareWechselrichterHersteller)
                 m_Laenderfreigabe = p_PvSpeicher.m_Laenderfreigabe
+                Zyklen = p_PvSpeicher.Zyklen
+                Lebensdauer = p_PvSpeicher.Lebensdauer
+                Garantie = p_PvSpeicher.Garantie
+                Batterietyp = p_PvSpeicher.Batterietyp
+                Ladewirkungsgrad = p_PvSpeicher.Ladewirkungsgrad
+                Entladewirkungsgrad = p_PvSpeicher.Entladewirkungsgrad
+                Nennladeleistung = p_PvSpeicher.Nennladeleistung
+                Nennentladeleistung = p_PvSpeicher.Nennentladeleistung
+                MaxLadeleistung = p_PvSpeicher.MaxLadeleistung
+                MaxEntladeleistung = p_PvSpeicher.MaxEntladeleistung
+                Ersatzstrom = p_PvSpeicher.Ersatzstrom
+                Inselfaehig = p_PvSpeicher.Inselfaehig
+                Dreiphasig = p_PvSpeicher.Dreiphasig
+                Erweiterbar = p_PvSpeicher.Erweiterbar
+                WechselrichterIntegriert = p_PvSpeicher.WechselrichterIntegriert
+                LadereglerIntegriert = p_PvSpeicher.LadereglerIntegriert
+                Erstellungsdatum = p_PvSpeicher.Erstellungsdatum
             End If
         End Sub
 
@@ -85,6 +102,16 @@ Namespace Galnelio.Artikel
             Get
                 Return m_Energiespeicher
             End Get
+        End Property
+
+        ''' <summary>Kapazität in Wh (dieselbe wie Energiespeicher).</summary>
+        Public Property Kapazitaet As Double
+            Get
+                Return m_Energiespeicher
+            End Get
+            Set(value As Double)
+                m_Energiespeicher = value
+            End Set
         End Property
 
         ''' <summary>Nutzbare Kapazität in Wh.</summary>
@@ -206,6 +233,51 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Anzahl der Vollzyklen.</summary>
+        Public Property Zyklen As Integer
+
+        ''' <summary>Lebensdauer in Jahren.</summary>
+        Public Property Lebensdauer As Integer
+
+        ''' <summary>Garantie in Jahren.</summary>
+        Public Property Garantie As Integer
+
+        ''' <summary>Zellchemie bzw. Bauart der Batterie.</summary>
+        Public Property Batterietyp As String = String.Empty
+
+        ''' <summary>Wirkungsgrad beim Laden als Anteil (0,95 = 95 %).</summary>
+        Public Property Ladewirkungsgrad As Double
+
+        ''' <summary>Wirkungsgrad beim Entladen als Anteil.</summary>
+        Public Property Entladewirkungsgrad As Double
+
+        ''' <summary>Nennladeleistung in W.</summary>
+        Public Property Nennladeleistung As Double
+
+        ''' <summary>Nennentladeleistung in W.</summary>
+        Public Property Nennentladeleistung As Double
+
+        ''' <summary>Höchste Ladeleistung in W; Decimal.MaxValue steht für keine Grenze.</summary>
+        Public Property MaxLadeleistung As Double
+
+        ''' <summary>Höchste Entladeleistung in W; Decimal.MaxValue steht für keine Grenze.</summary>
+        Public Property MaxEntladeleistung As Double
+
+        Public Property Ersatzstrom As Boolean
+
+        Public Property Inselfaehig As Boolean
+
+        Public Property Dreiphasig As Boolean
+
+        Public Property Erweiterbar As Boolean
+
+        Public Property WechselrichterIntegriert As Boolean
+
+        Public Property LadereglerIntegriert As Boolean
+
+        ''' <summary>Anlagedatum eines Benutzerspeichers.</summary>
+        Public Property Erstellungsdatum As Date
+
         Public Overrides Function Copy() As Object
             Return New PvSpeicher(Me)
         End Function
@@ -224,6 +296,23 @@ Namespace Galnelio.Artikel
                 Case "Foerderfaehig" : m_Foerderfaehig = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "Netzparallel" : m_Netzparallel = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "MaxAnzahlZyklen" : m_MaxAnzahlZyklen = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "Zyklen" : Zyklen = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "Lebensdauer" : Lebensdauer = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "Garantie" : Garantie = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "Batterietyp" : Batterietyp = p_reader.ReadElementString()
+                Case "Ladewirkungsgrad" : Ladewirkungsgrad = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "Entladewirkungsgrad" : Entladewirkungsgrad = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "Nennladeleistung" : Nennladeleistung = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "Nennentladeleistung" : Nennentladeleistung = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "MaxLadeleistung" : MaxLadeleistung = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "MaxEntladeleistung" : MaxEntladeleistung = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "Ersatzstrom" : Ersatzstrom = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "Inselfaehig" : Inselfaehig = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "Dreiphasig" : Dreiphasig = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "Erweiterbar" : Erweiterbar = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "WechselrichterIntegriert" : WechselrichterIntegriert = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "LadereglerIntegriert" : LadereglerIntegriert = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "Erstellungsdatum" : Erstellungsdatum = XmlConvert.ToDateTime(p_reader.ReadElementString(), XmlDateTimeSerializationMode.RoundtripKind)
                 Case "Berechnungssystem"
                     m_Berechnungssystem = New Galnelio.Typ.PVSpeicherBerechnungssystem
                     m_Berechnungssystem.ReadXml(p_reader)
@@ -252,6 +341,23 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Foerderfaehig", XmlConvert.ToString(m_Foerderfaehig))
             p_writer.WriteElementString("Netzparallel", XmlConvert.ToString(m_Netzparallel))
             p_writer.WriteElementString("MaxAnzahlZyklen", XmlConvert.ToString(m_MaxAnzahlZyklen))
+            p_writer.WriteElementString("Zyklen", XmlConvert.ToString(Zyklen))
+            p_writer.WriteElementString("Lebensdauer", XmlConvert.ToString(Lebensdauer))
+            p_writer.WriteElementString("Garantie", XmlConvert.ToString(Garantie))
+            p_writer.WriteElementString("Batterietyp", Batterietyp)
+            p_writer.WriteElementString("Ladewirkungsgrad", XmlConvert.ToString(Ladewirkungsgrad))
+            p_writer.WriteElementString("Entladewirkungsgrad", XmlConvert.ToString(Entladewirkungsgrad))
+            p_writer.WriteElementString("Nennladeleistung", XmlConvert.ToString(Nennladeleistung))
+            p_writer.WriteElementString("Nennentladeleistung", XmlConvert.ToString(Nennentladeleistung))
+            p_writer.WriteElementString("MaxLadeleistung", XmlConvert.ToString(MaxLadeleistung))
+            p_writer.WriteElementString("MaxEntladeleistung", XmlConvert.ToString(MaxEntladeleistung))
+            p_writer.WriteElementString("Ersatzstrom", XmlConvert.ToString(Ersatzstrom))
+            p_writer.WriteElementString("Inselfaehig", XmlConvert.ToString(Inselfaehig))
+            p_writer.WriteElementString("Dreiphasig", XmlConvert.ToString(Dreiphasig))
+            p_writer.WriteElementString("Erweiterbar", XmlConvert.ToString(Erweiterbar))
+            p_writer.WriteElementString("WechselrichterIntegriert", XmlConvert.ToString(WechselrichterIntegriert))
+            p_writer.WriteElementString("LadereglerIntegriert", XmlConvert.ToString(LadereglerIntegriert))
+            p_writer.WriteElementString("Erstellungsdatum", XmlConvert.ToString(Erstellungsdatum, XmlDateTimeSerializationMode.RoundtripKind))
             If m_Berechnungssystem IsNot Nothing Then
                 p_writer.WriteStartElement("Berechnungssystem")
                 m_Berechnungssystem.WriteXml(p_writer)
