@@ -473,8 +473,66 @@ Partial Public Class UserRoofComplete
         Me.RoofFrame.AutoScrollPosition = Point.Empty
     End Sub
 
+    ''' <summary>
+    ''' Die Darstellungsgroessen des Moduls hochkant und quer kommen aus seinen Abmessungen; das
+    ''' Programm passt sie ueber eventModulGroesseAbhaenigVomGestellsystemBerechnen dem
+    ''' Gestellsystem an. Width ist die waagrechte, Height die Ausdehnung in Fallrichtung.
+    ''' </summary>
     Public Sub aktualisierePVModul(ByVal p_PVModul As Galnelio.Interface.Zeichnung.IPVModul)
+        If p_PVModul IsNot Nothing Then
+            Dim breite_mm As Decimal = p_PVModul.Breite_mm
+            Dim laenge_mm As Decimal = p_PVModul.Laenge_mm
+            RaiseEvent eventModulGroesseAbhaenigVomGestellsystemBerechnen(Me, p_PVModul, breite_mm, laenge_mm, True)
+            Me.m_ModulSizeHochkantDarstellung_mm = New Size(CInt(breite_mm), CInt(laenge_mm))
+
+            breite_mm = p_PVModul.Breite_mm
+            laenge_mm = p_PVModul.Laenge_mm
+            RaiseEvent eventModulGroesseAbhaenigVomGestellsystemBerechnen(Me, p_PVModul, breite_mm, laenge_mm, False)
+            Me.m_ModulSizeQuerDarstellung_mm = New Size(CInt(laenge_mm), CInt(breite_mm))
+        End If
         Me.RoofElemente1.Refresh()
     End Sub
+
+#Region "Namen, unter denen das Programm das Dach anspricht"
+    ''' <summary>Die Zeichenflaeche mit den Elementen des Daches.</summary>
+    Public ReadOnly Property RoofElemente As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
+    Public ReadOnly Property Zeichnung As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
+    ''' <summary>Die Daten der Dachzeichnung (DatenZeichnung).</summary>
+    Public ReadOnly Property RoofData As Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
+
+    Public ReadOnly Property DachDaten As Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
+
+    Public ReadOnly Property Data As Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
+
+    Public Sub setDaten(ByVal p_Daten As Data.Dachzeichnung)
+        Me.DatenZeichnung = p_Daten
+    End Sub
+
+    Public Function PVModulNachId(ByVal p_id As Integer) As Controls.PVModul
+        Return Me.RoofElemente1.getPVModulAusListe(p_id)
+    End Function
+#End Region
 
 End Class

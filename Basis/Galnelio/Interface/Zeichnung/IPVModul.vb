@@ -6,6 +6,9 @@ Namespace Galnelio.Interface.Zeichnung
         ReadOnly Property Modulneigung_grad As Decimal
         ReadOnly Property Technologie As Galnelio.Typ.Zellen
         ReadOnly Property Zellenmaterial As Galnelio.Typ.Zellenmaterial
+        ''' <summary>Abmessungen des Moduls hochkant: Breite waagrecht, Laenge in Fallrichtung.</summary>
+        ReadOnly Property Laenge_mm As Decimal
+        ReadOnly Property Breite_mm As Decimal
     End Interface
 
 End Namespace
