@@ -186,7 +186,7 @@ Partial Public Class RoofElemente
         If p_ErzwingeLoeschen _
             OrElse (neuBerechnen AndAlso (m_ListePVModule Is Nothing OrElse m_ListePVModule.Count = 0)) Then
             ' löscht alle Module
-            DeleteAllModule()
+            DeleteAllModules()
             ' The roof is marked as changed after the modules are deleted.
             SetzeDachGeaendert(True)
         End If

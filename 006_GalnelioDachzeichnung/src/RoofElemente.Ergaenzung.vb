@@ -2819,4 +2819,16 @@ Partial Public Class RoofElemente
         RaiseEvent eventDachobjektAnzahlChanged(Me, EventArgs.Empty, Me.ListeStoerObjekte.Count)
     End Sub
 
+    ''' <summary>
+    ''' Entfernt alle Module, Modulfelder und Generatoreinheiten wie DeleteAllModule, ohne danach
+    ''' UpdateProjektMonitor12 anzustossen (das es selbst aufruft).
+    ''' </summary>
+    Public Sub DeleteAllModules()
+        m_ListePVModule = New List(Of Controls.PVModul)()
+        m_ListeModulFelder = New List(Of Controls.ModulField)()
+        m_PvGeneratorEinheiten = New List(Of Controls.IGeneratorEinheit)()
+        UpdatePVModulZusammengehoerigeListe()
+        res_InstanceCreateModulliste(RectangleF.Empty)
+    End Sub
+
 End Class

@@ -150,7 +150,12 @@ Partial Public Class UserRoofComplete
 
     Public Property ProjektID As Integer
 
-    Public Property Projekt As Object
+    ''' <summary>Die Daten der Zeichnung; aus ihnen liest die Platzierung das Gestellsystem.</summary>
+    Public ReadOnly Property Projekt As Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
 
     Public Property RandLEDModul As RandLEDFeld
 
