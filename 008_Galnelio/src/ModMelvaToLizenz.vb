@@ -413,7 +413,7 @@ Public Module ModMelvaToLizenz
         Dim dtInstallDate As Date = getInstallDateFromRegistry()
         Dim tsTimespan As TimeSpan = dtNow.Subtract(dtInstallDate)
 
-        ModMsgBox.initMsgBox(AddressOf ModMsgBox.MsgBox, AddressOf ModMsgBox.MsgBoxTimer)
+        Galnelio.Lizenz.ModMsgBox.initMsgBox(AddressOf ModMsgBox.MsgBox, AddressOf ModMsgBox.MsgBoxTimer)
 
         Try
             Dim strURL As String = "http://aktivierung.galnelio.example/"
