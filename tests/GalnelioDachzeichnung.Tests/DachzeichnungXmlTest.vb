@@ -121,4 +121,20 @@ Public Class DachzeichnungXmlTest
         Assert.Equal(New SizeF(120, 80), gelesen.Size)
     End Sub
 
+    ' A chimney 1 m x 1 m, 1.5 m high, at 2 m / 1 m on the roof is saved with the drawing under its
+    ' own type and read back as the same kind of obstacle with the same corners and height.
+    <Fact>
+    Public Sub Dachzeichnung_MitKamin_SpeichernUndLesen()
+        Dim zeichnung As Dachzeichnung = Dach()
+        Dim kamin As New KaminEckig(7, "Kamin", Nothing, False, 2D, 1D, 1D, 1D, 1.5D, 180D, False)
+        zeichnung.ListeDachobjekte = New List(Of Dachobjekt) From {kamin}
+
+        Dim gelesen As Dachzeichnung = Lesen(Speichern(zeichnung))
+
+        Assert.Equal(1, gelesen.ListeDachobjekte.Count)
+        Dim gelesenerKamin As KaminEckig = Assert.IsType(Of KaminEckig)(gelesen.ListeDachobjekte(0))
+        Assert.Equal(1.5D, gelesenerKamin.h_Hoehe_m)
+        Assert.Equal(kamin.ListeEckpunkteVonLinksUnten_m, gelesenerKamin.ListeEckpunkteVonLinksUnten_m)
+    End Sub
+
 End Class

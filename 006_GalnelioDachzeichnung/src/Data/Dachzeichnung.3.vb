@@ -196,12 +196,10 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_ListePvGeneratorEinheiten)) Then
             p_writer.WriteStartElement("ListePvGeneratorEinheiten")
             ' The list holds interface references, so items can be different implementations. Each
-            ' Item therefore records its concrete type before its data.
+            ' entry therefore records its concrete type as its Type attribute.
             For Each i As IGeneratoreinheit In m_ListePvGeneratorEinheiten
-                p_writer.WriteStartElement("Item")
-                p_writer.WriteStartElement("Type")
-                p_writer.WriteString(i.GetType.AssemblyQualifiedName)
-                p_writer.WriteEndElement()
+                p_writer.WriteStartElement("Generatoren")
+                p_writer.WriteAttributeString("Type", i.GetType.AssemblyQualifiedName)
                 i.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -268,12 +266,10 @@ Partial Public Class Dachzeichnung
         If Not (IsNothing(m_listeDachobjekte)) Then
             p_writer.WriteStartElement("Listedachobjekte")
             ' Roof objects can be subclasses of Dachobjekt, so each Item stores its runtime type
-            ' ahead of the object's own content.
+            ' as its Type attribute.
             For Each i As Dachobjekt In m_listeDachobjekte
                 p_writer.WriteStartElement("Item")
-                p_writer.WriteStartElement("Type")
-                p_writer.WriteString((i).GetType.AssemblyQualifiedName)
-                p_writer.WriteEndElement()
+                p_writer.WriteAttributeString("Type", (i).GetType.AssemblyQualifiedName)
                 i.writeXML(p_writer)
                 p_writer.WriteEndElement()
             Next
@@ -283,13 +279,11 @@ Partial Public Class Dachzeichnung
         ' Liste der Schatten
         If Not (IsNothing(m_listeSchatten)) Then
             p_writer.WriteStartElement("ListeSchatten")
-            ' As with roof objects, each shadow stores its runtime type first because the list can
+            ' As with roof objects, each shadow stores its runtime type as an attribute because the list can
             ' mix Shadow subclasses.
             For Each i As Shadow In m_listeSchatten
                 p_writer.WriteStartElement("Item")
-                p_writer.WriteStartElement("Type")
-                p_writer.WriteString((i).GetType.AssemblyQualifiedName)
-                p_writer.WriteEndElement()
+                p_writer.WriteAttributeString("Type", (i).GetType.AssemblyQualifiedName)
                 i.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             Next
