@@ -46,21 +46,7 @@ Partial Class Dachobjekt
 
     Public Property Marking As Boolean
 
-    Public Function GetRealRegion(Optional ByVal p1 As Single = Nothing, Optional ByVal p2 As Single = Nothing) As System.Drawing.Region
-        Return Nothing
-    End Function
-
     Public Function GetGraphicsPath_mm(ByVal p1 As Single, ByVal p2 As Single, ByVal p3 As Integer) As System.Drawing.Drawing2D.GraphicsPath
-        Return Nothing
-    End Function
-
-    ' MIXED
-    Public Function ptsDP2(Optional ByVal p1 As Object = Nothing) As Object
-        Return Nothing
-    End Function
-
-    ' MIXED
-    Public Function ptsDP(Optional ByVal p1 As Object = Nothing) As Object
         Return Nothing
     End Function
 
@@ -276,6 +262,30 @@ Partial Class Dachobjekt
     Public Sub refreshDisplay()
         Me.updateImage()
     End Sub
+
+    ''' <summary>The corners in cm (the array itself, as GetDispTurbObjektVertices).</summary>
+    Public ReadOnly Property ptsDP2 As PointF()
+        Get
+            Return m_PointsInCM
+        End Get
+    End Property
+
+    ''' <summary>The corners on the drawing (the array itself, as GetPixelVertices).</summary>
+    Public ReadOnly Property ptsDP As Point()
+        Get
+            Return m_Points
+        End Get
+    End Property
+
+
+    ''' <summary>The obstacle's area on the drawing, moved by the given offset.</summary>
+    Public Function GetRealRegion(Optional ByVal p_OffsetX As Single = 0, Optional ByVal p_OffsetY As Single = 0) As Region
+        Dim pfad As New Drawing2D.GraphicsPath()
+        If m_Points IsNot Nothing AndAlso m_Points.Length > 2 Then
+            pfad.AddPolygon(m_Points.Select(Function(p) New PointF(p.X + p_OffsetX, p.Y + p_OffsetY)).ToArray())
+        End If
+        Return New Region(pfad)
+    End Function
 
 End Class
 
