@@ -35,6 +35,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       this.Nominalzins = p_Variante.Nominalzins;
       this.Laufzeit = p_Variante.Laufzeit;
       this.Anlaufjahre = p_Variante.Anlaufjahre;
+      this.Auszahlung = p_Variante.Auszahlung;
+      this.Darlehenssumme = p_Variante.Darlehenssumme;
     }
 
     public Variante(string p_Name, int p_Laufzeit, int p_Anlaufjahre, int p_Zinsbindungsfrist, decimal p_Nominalzins)
@@ -115,6 +117,12 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         case "Nominalzins":
           this.Nominalzins = Helper.XML.ToDecimal(reader.ReadElementString());
           break;
+        case "Auszahlung":
+          this.Auszahlung = Helper.XML.ToDecimal(reader.ReadElementString());
+          break;
+        case "Darlehenssumme":
+          this.Darlehenssumme = Helper.XML.ToDecimal(reader.ReadElementString());
+          break;
         default:
           return false;
       }
@@ -133,6 +141,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       // XmlConvert writes culture-invariant text, so a rate of 3.5 is stored as "3.5" regardless
       // of the UI language.
       writer.WriteElementString("Nominalzins", XmlConvert.ToString(Nominalzins));
+      writer.WriteElementString("Auszahlung", XmlConvert.ToString(Auszahlung));
+      writer.WriteElementString("Darlehenssumme", XmlConvert.ToString(Darlehenssumme));
     }
     #endregion
     #region Equals
