@@ -38,9 +38,6 @@ Partial Class Kabel
 
     Public Property Placed As Object
 
-    Public Sub SetDrawScale(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
-    End Sub
-
     Public Property guid As Object
 
     Public Property IDAnschlussDose As Object
@@ -108,6 +105,11 @@ Partial Class Kabel
     ''' <summary>Adds a waypoint to the cable's course (setKabelVerlaufspunkt).</summary>
     Public Sub PointFinWaypoint_cmME_bearbeitung(ByVal p_Punkt As PointF, ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single, ByVal p_Faktor As Single)
         Me.setKabelVerlaufspunkt(p_Punkt, CDec(p_OffsetX_cm), CDec(p_OffsetY_cm), CDec(p_Faktor))
+    End Sub
+
+    ''' <summary>Lays the cable onto the drawing with the given scale and offset (scaleObject).</summary>
+    Public Sub SetDrawScale(ByVal p_FaktorX As Single, ByVal p_FaktorY As Single, ByVal p_OffsetX As Single, ByVal p_OffsetY As Single)
+        Me.scaleObject(p_FaktorX, p_FaktorY, p_OffsetX, p_OffsetY)
     End Sub
 
 End Class
