@@ -48,7 +48,7 @@ Partial Module ModPVscout
             Next
 
             'gibt es einen Text -> eigene Seite wahr
-            If Not LeerOderNothing(g_projekt.DruckdatenEigeneSeiten.Text) Then
+            If Not LeerOderNothing(g_projekt.DruckdatenEigeneSeiten.Freitext) Then
                 Return True
             End If
 
