@@ -31,6 +31,7 @@ Namespace Galnelio.Artikel
         Private m_Pmpp_NegTol As Decimal
         Private m_Pmpp_PosTol As Decimal
         Private m_ZellenInReihe As Integer
+        Private m_ModulRahmen As Galnelio.Typ.PVModulrahmen = Galnelio.Typ.PVModulrahmen.UNBEKANNT
 
         Public Sub New()
             MyBase.New()
@@ -56,10 +57,21 @@ Namespace Galnelio.Artikel
                 m_Pmpp_NegTol = p_PVModul.m_Pmpp_NegTol
                 m_Pmpp_PosTol = p_PVModul.m_Pmpp_PosTol
                 m_ZellenInReihe = p_PVModul.m_ZellenInReihe
+                m_ModulRahmen = p_PVModul.m_ModulRahmen
             End If
         End Sub
 
 #Region "Eigenschaften"
+        ''' <summary>Rahmenart des Moduls (gerahmt, rahmenlos); nach ihr richten sich Klemmen und Blindmodul.</summary>
+        Public Property ModulRahmen As Galnelio.Typ.PVModulrahmen
+            Get
+                Return m_ModulRahmen
+            End Get
+            Set(value As Galnelio.Typ.PVModulrahmen)
+                m_ModulRahmen = value
+            End Set
+        End Property
+
         ''' <summary>Nennleistung im MPP bei STC.</summary>
         Public Property Pmpp_W As Decimal Implements IPVModul.Pmpp_W
             Get
@@ -343,6 +355,9 @@ Namespace Galnelio.Artikel
                 Case "Pmpp_NegTol" : m_Pmpp_NegTol = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "Pmpp_PosTol" : m_Pmpp_PosTol = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "ZellenInReihe" : m_ZellenInReihe = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "ModulRahmen"
+                    m_ModulRahmen = New Galnelio.Typ.PVModulrahmen
+                    m_ModulRahmen.ReadXml(p_reader)
                 Case Else
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
@@ -368,6 +383,11 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Pmpp_NegTol", XmlConvert.ToString(m_Pmpp_NegTol))
             p_writer.WriteElementString("Pmpp_PosTol", XmlConvert.ToString(m_Pmpp_PosTol))
             p_writer.WriteElementString("ZellenInReihe", XmlConvert.ToString(m_ZellenInReihe))
+            If m_ModulRahmen IsNot Nothing Then
+                p_writer.WriteStartElement("ModulRahmen")
+                m_ModulRahmen.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
         End Sub
 #End Region
 
