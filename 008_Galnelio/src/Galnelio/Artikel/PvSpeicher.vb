@@ -65,6 +65,8 @@ Namespace Galnelio.Artikel
                 WechselrichterIntegriert = p_PvSpeicher.WechselrichterIntegriert
                 LadereglerIntegriert = p_PvSpeicher.LadereglerIntegriert
                 Erstellungsdatum = p_PvSpeicher.Erstellungsdatum
+                ID = p_PvSpeicher.ID
+                AnzahlBatteriemodule = p_PvSpeicher.AnzahlBatteriemodule
             End If
         End Sub
 
@@ -278,6 +280,20 @@ Namespace Galnelio.Artikel
         ''' <summary>Anlagedatum eines Benutzerspeichers.</summary>
         Public Property Erstellungsdatum As Date
 
+        ''' <summary>Kennung des Speichers in der Benutzerdatenbank.</summary>
+        Public Property ID As Guid
+
+        ''' <summary>Anzahl der Batteriemodule, aus denen der Speicher besteht.</summary>
+        Public Property AnzahlBatteriemodule As Integer
+
+        Public Function getAnzahlModule() As Integer
+            Return AnzahlBatteriemodule
+        End Function
+
+        Public Function Clone() As Object
+            Return Copy()
+        End Function
+
         Public Overrides Function Copy() As Object
             Return New PvSpeicher(Me)
         End Function
@@ -313,6 +329,8 @@ Namespace Galnelio.Artikel
                 Case "WechselrichterIntegriert" : WechselrichterIntegriert = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "LadereglerIntegriert" : LadereglerIntegriert = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "Erstellungsdatum" : Erstellungsdatum = XmlConvert.ToDateTime(p_reader.ReadElementString(), XmlDateTimeSerializationMode.RoundtripKind)
+                Case "ID" : ID = New Guid(p_reader.ReadElementString())
+                Case "AnzahlBatteriemodule" : AnzahlBatteriemodule = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "Berechnungssystem"
                     m_Berechnungssystem = New Galnelio.Typ.PVSpeicherBerechnungssystem
                     m_Berechnungssystem.ReadXml(p_reader)
@@ -358,6 +376,8 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("WechselrichterIntegriert", XmlConvert.ToString(WechselrichterIntegriert))
             p_writer.WriteElementString("LadereglerIntegriert", XmlConvert.ToString(LadereglerIntegriert))
             p_writer.WriteElementString("Erstellungsdatum", XmlConvert.ToString(Erstellungsdatum, XmlDateTimeSerializationMode.RoundtripKind))
+            p_writer.WriteElementString("ID", ID.ToString())
+            p_writer.WriteElementString("AnzahlBatteriemodule", XmlConvert.ToString(AnzahlBatteriemodule))
             If m_Berechnungssystem IsNot Nothing Then
                 p_writer.WriteStartElement("Berechnungssystem")
                 m_Berechnungssystem.WriteXml(p_writer)
