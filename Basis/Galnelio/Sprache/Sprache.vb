@@ -23,6 +23,14 @@ Namespace Galnelio.Sprache
             m_Texte(p_TextKey) = p_Text
         End Sub
 
+        ''' <summary>
+        ''' Stellt die Sprache der Texte ein. Das Programm bringt keine Sprachdateien mit: die Texte
+        ''' bleiben die mit setText eingetragenen, sonst der Schlüssel selbst.
+        ''' </summary>
+        Public Shared Sub readLanguageFile(ByVal p_CultureInfo As System.Globalization.CultureInfo)
+            If p_CultureInfo IsNot Nothing Then CurrentCultureInfo = p_CultureInfo
+        End Sub
+
         Public Shared Function getText(ByVal p_TextKey As String) As String
             If p_TextKey Is Nothing Then Return String.Empty
             Dim text As String = Nothing
