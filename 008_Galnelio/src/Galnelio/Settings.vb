@@ -681,11 +681,11 @@ Public Class Settings
         End Set
     End Property
 
-    Public Property DefaultPVM As PVModul
+    Public Property DefaultPVM As Galnelio.Artikel.PVModul
         Get
-            Return CType(GetValue(SettingsParameter.DefaultPVM), PVModul)
+            Return CType(GetValue(SettingsParameter.DefaultPVM), Galnelio.Artikel.PVModul)
         End Get
-        Set(value As PVModul)
+        Set(value As Galnelio.Artikel.PVModul)
             SetValue(SettingsParameter.DefaultPVM, value)
         End Set
     End Property
