@@ -1,0 +1,65 @@
+Namespace Galnelio.Auslegung.Kombination
+
+    ''' <summary>
+    ''' Die Kombinationen, die die Auslegung gefunden hat, in ihrer Reihenfolge.
+    ''' </summary>
+    Public Class DataList
+        Implements ICloneable
+
+        Private m_listKombinationen As List(Of Data)
+
+        Public Sub New()
+            m_listKombinationen = New List(Of Data)
+        End Sub
+
+        Public Function getKombinationen() As List(Of Data)
+            Return m_listKombinationen
+        End Function
+
+        Public Function getKombination(ByVal p_Index As Integer) As Data
+            Return getItem(p_Index)
+        End Function
+
+        ''' <summary>Die Kombination an der Stelle, Nothing außerhalb der Liste.</summary>
+        Public Function getItem(ByVal p_Index As Integer) As Data
+            If p_Index < 0 OrElse p_Index >= m_listKombinationen.Count Then Return Nothing
+            Return m_listKombinationen(p_Index)
+        End Function
+
+        Default Public ReadOnly Property Item(ByVal p_Index As Integer) As Data
+            Get
+                Return m_listKombinationen(p_Index)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return m_listKombinationen.Count
+            End Get
+        End Property
+
+        ''' <summary>Hängt die Kombination an und gibt ihre Stelle zurück.</summary>
+        Public Function addKombination(ByVal p_Kombination As Data) As Integer
+            m_listKombinationen.Add(p_Kombination)
+            Return m_listKombinationen.Count - 1
+        End Function
+
+        Public Sub Add(ByVal p_Kombination As Data)
+            m_listKombinationen.Add(p_Kombination)
+        End Sub
+
+        ''' <summary>Kopie der Liste, jede Kombination kopiert.</summary>
+        Public Function Copy() As DataList
+            Dim kopie As New DataList
+            For Each kombi As Data In m_listKombinationen
+                kopie.m_listKombinationen.Add(If(kombi Is Nothing, Nothing, kombi.Copy()))
+            Next
+            Return kopie
+        End Function
+
+        Public Function Clone() As Object Implements ICloneable.Clone
+            Return Copy()
+        End Function
+    End Class
+
+End Namespace
