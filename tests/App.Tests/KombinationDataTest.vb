@@ -1,0 +1,93 @@
+Imports Xunit
+Imports Galnelio.Auslegung
+
+''' <summary>
+''' Die Kombination der Auslegung (Galnelio.Auslegung.Kombination.Data): Zusammenfassen gleicher
+''' Verschaltungen, Summen über die Verschaltungen und die Prüfung der Phasenschieflast.
+''' </summary>
+Public Class KombinationDataTest
+
+    Private Shared Function wr(ByVal p_Nummer As String, ByVal p_PacNenn_VA As Decimal, ByVal p_Phasen As Integer) As Global.PVscout.Artikel.Wechselrichter
+        Dim w As New Global.PVscout.Artikel.Wechselrichter()
+        w.Artikelnummer = p_Nummer
+        w.PacNenn_VA = p_PacNenn_VA
+        w.PacMax_VA = p_PacNenn_VA
+        w.AnzahlEinspeisephasen = p_Phasen
+        Return w
+    End Function
+
+    Private Shared Function verschaltung(ByVal p_Wr As Global.PVscout.Artikel.Wechselrichter, ByVal p_Strings As Integer, ByVal p_ModuleProString As Integer) As Verschaltung
+        Dim modul As New Galnelio.Artikel.PVModul()
+        modul.Pmpp_W = 400D
+        Dim klemmen As New Anschlussklemme.DataList()
+        klemmen.ArrAnschlussklemmen = {New Anschlussklemme.Data With {.MPPT = 0, .AnzStrings = p_Strings, .AnzModuleProString = p_ModuleProString, .PVModul = modul}}
+        Return New Verschaltung With {.Wechselrichter = p_Wr, .ArrAnschlussklemmen = klemmen}
+    End Function
+
+    ''' <summary>
+    ''' A, B, A, A wird zu den Anzahlen 3, 1, 0, 0; gruppiert und ungruppiert ergeben dieselben Summen.
+    ''' A: 2 Stränge zu 10 Modulen = 20 Module, B: 1 Strang zu 8 = 8 Module;
+    ''' 3 * 20 + 8 = 68 Module, 68 * 400 W = 27200 W; Wechselrichter 3 + 1 = 4.
+    ''' </summary>
+    <Fact>
+    Public Sub GleicheVerschaltungenWerdenZusammengefasst()
+        Dim kombi As New Kombination.Data()
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-B", 3000D, 1), 1, 8), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+
+        Assert.False(kombi.isgruppiert())
+        kombi.gruppieren()
+
+        Assert.True(kombi.isgruppiert())
+        Assert.Equal(New Integer() {3, 1, 0, 0}, kombi.m_listVerschaltungenWieOft.ToArray())
+        Assert.Equal(2, kombi.getVerschaltungen(True).Count)
+        Assert.Equal(68, kombi.getAnzahlPVModule(True))
+        Assert.Equal(68, kombi.getAnzahlPVModule(False))
+        Assert.Equal(27200.0, kombi.getGesamtPVLeistung_W(True))
+        Assert.Equal(27200.0, kombi.getGesamtPVLeistung_W(False))
+        Assert.Equal(4, kombi.getAnzahlWechselrichter())
+    End Sub
+
+    ''' <summary>
+    ''' Einphasige Wechselrichter kommen auf die am wenigsten belastete Phase.
+    ''' 4600 + 3000 + 2000 VA: L1 4600, L2 3000, L3 2000, Schieflast 2600 VA, unter 4600: eingehalten.
+    ''' Zweimal 5000 VA: L1 5000, L2 5000, L3 0, Schieflast 5000 VA, über 4600: nicht eingehalten.
+    ''' Ein dreiphasiger Wechselrichter belastet alle Phasen gleich und ändert nichts.
+    ''' </summary>
+    <Fact>
+    Public Sub PhasenschieflastWirdGegenDieGrenzeGeprueft()
+        Dim verteilt As New Kombination.Data()
+        verteilt.addVerschaltung(verschaltung(wr("E-1", 4600D, 1), 1, 10), 1)
+        verteilt.addVerschaltung(verschaltung(wr("E-2", 3000D, 1), 1, 8), 1)
+        verteilt.addVerschaltung(verschaltung(wr("E-3", 2000D, 1), 1, 5), 1)
+        verteilt.addVerschaltung(verschaltung(wr("D-1", 10000D, 3), 2, 12), 1)
+        Assert.True(verteilt.PhasenschieflastEingehalten(4600))
+
+        Dim schief As New Kombination.Data()
+        schief.addVerschaltung(verschaltung(wr("E-5", 5000D, 1), 1, 12), 2)
+        Assert.False(schief.PhasenschieflastEingehalten(4600))
+    End Sub
+
+    ''' <summary>
+    ''' Eine Kopie ist dieselbe Kombination; eine andere Anzahl oder ein anderer Wechselrichter nicht.
+    ''' </summary>
+    <Fact>
+    Public Sub GleichheitNachVerschaltungenUndAnzahl()
+        Dim kombi As New Kombination.Data()
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 2)
+        Dim kopie As Kombination.Data = kombi.Copy()
+
+        Assert.True(Kombination.Data.Equals(kombi, kopie))
+
+        kopie.m_listVerschaltungenWieOft(0) = 3
+        Assert.False(Kombination.Data.Equals(kombi, kopie))
+        Assert.Equal(2, kombi.m_listVerschaltungenWieOft(0))
+
+        Dim andere As New Kombination.Data()
+        andere.addVerschaltung(verschaltung(wr("WR-C", 5000D, 3), 2, 10), 2)
+        Assert.False(kombi.Equals(andere))
+    End Sub
+
+End Class
