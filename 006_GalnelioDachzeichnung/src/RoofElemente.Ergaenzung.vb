@@ -80,8 +80,18 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function BerechneRoofTop() As Object
-        Return Nothing
+    ''' <summary>
+    ''' Das Rechteck (Pixel) der gueltigen Dachflaeche nach Abzug der Raender, in dem Module liegen
+    ''' koennen: die Flaeche in mm, wie die Module umgerechnet (mm / 10 * MultFaktor + Versatz).
+    ''' </summary>
+    Public Function BerechneRoofTop() As RectangleF
+        Dim flaeche_mm As RectangleF
+        Using grafik As Graphics = Me.CreateGraphics()
+            flaeche_mm = Me.GetRegionValidReal(0, False).GetBounds(grafik)
+        End Using
+        Return New RectangleF(flaeche_mm.X / 10 * Me.MultFaktor + m_OffsetXTemp_cm + Rahmenbreite / 2, _
+                              flaeche_mm.Y / 10 * Me.MultFaktor + m_OffsetYTemp_cm + Rahmenbreite / 2, _
+                              flaeche_mm.Width / 10 * Me.MultFaktor, flaeche_mm.Height / 10 * Me.MultFaktor)
     End Function
 
     Public Function BerechneVerschattung() As Object
@@ -514,7 +524,12 @@ Partial Public Class RoofElemente
 
 
 
-    Public Property MultFaktor As Single
+    ''' <summary>Faktor mm/10 zu Pixel bei der Platzierung: der Zoom (ScaleFactor).</summary>
+    Public ReadOnly Property MultFaktor As Single
+        Get
+            Return Me.ScaleFactor
+        End Get
+    End Property
 
     Public Sub NachVerschieben()
     End Sub
@@ -560,8 +575,22 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
-        Return False
+    ''' <summary>
+    ''' True, wenn das Modul ganz in der gueltigen Flaeche liegt, keinen Sperrbereich beruehrt und
+    ''' kein anderes Modul an seiner Stelle liegt.
+    ''' </summary>
+    Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p_Modul As Controls.PVModul, ByVal p_SperrRegion As Region, ByVal p_GueltigeRegion As Region) As Boolean
+        ' Die Flaechen sind in mm (GetRegionValidReal), wie die Lage des Moduls in LocationInMM.
+        Dim modul_mm As New Rectangle(p_Modul.locationInMM, Size.Round(p_Modul.sizeInMM))
+        If p_SperrRegion IsNot Nothing Then
+            Dim gesperrt As Region = p_SperrRegion.Clone()
+            gesperrt.Intersect(modul_mm)
+            Using grafik As Graphics = Me.CreateGraphics()
+                If Not gesperrt.IsEmpty(grafik) Then Return False
+            End Using
+        End If
+        If p_GueltigeRegion IsNot Nothing AndAlso Not Me.IsRegionInRegion(New Region(modul_mm), p_GueltigeRegion) Then Return False
+        Return Not Me.HasModulOn(modul_mm)
     End Function
 
     Public Property PunktEbene As Object
@@ -576,9 +605,21 @@ Partial Public Class RoofElemente
 
     Public Property Randabstand As Single
 
-    Public Property RasterHersteller As Object
+    ''' <summary>Raster des Gestellherstellers: nach Breite_mm bzw. Hoehe_mm versetzt die Platzierung die naechste Spalte bzw. Reihe, solange der Versatz aktiv ist.</summary>
+    Public Property RasterHersteller As New RasterVersatz()
 
-    Public Property RasterSchlepp As Object
+    ''' <summary>Raster des Schleppens (Verschieben mit der Maus), wie RasterHersteller.</summary>
+    Public Property RasterSchlepp As New RasterVersatz()
+
+    ''' <summary>Ein Raster, in dessen Breite/Hoehe die Module liegen, und der Versatz (Spalten, Reihen) zum naechsten Block.</summary>
+    Public Class RasterVersatz
+        Public Property Breite_mm As Decimal
+        Public Property Hoehe_mm As Decimal
+        Public Property SpaltenVersatz As Decimal
+        Public Property ReihenVersatz As Decimal
+        Public Property SpaltenVersatzAktiv As Boolean
+        Public Property ReihenVersatzAktiv As Boolean
+    End Class
 
     Public Function RecalcModule() As Object
         Return Nothing
