@@ -91,4 +91,50 @@ Public Class DachzeichnungXmlTest
         Assert.Equal(55.2D, zeichnung.getFlacheBesetzbar_qm(), 3)
     End Sub
 
+    ' A connection box keeps its pole cables, position and size through the drawing's XML (the
+    ' loader lays the box out again from Location_m and Size).
+    <Fact>
+    Public Sub Anschlussdose_SpeichernUndLesen()
+        Dim dose As New AnschlussDosePVModul()
+        dose.ID = 5
+        dose.PlusPolIDKabel = 4
+        dose.MinusPolIDKabel = 7
+        dose.Location_m = New PointF(2.5F, 1.2F)
+        dose.Size = New SizeF(120, 80)
+
+        Dim text As New StringWriter()
+        Using writer As XmlWriter = XmlWriter.Create(text)
+            writer.WriteStartElement("AnschlussDosePVModul")
+            dose.WriteXml(writer)
+            writer.WriteEndElement()
+        End Using
+        Dim gelesen As New AnschlussDosePVModul()
+        Using reader As XmlReader = XmlReader.Create(New StringReader(text.ToString()))
+            reader.MoveToContent()
+            gelesen.ReadXml(reader)
+        End Using
+
+        Assert.Equal(5, gelesen.ID)
+        Assert.Equal(4, gelesen.PlusPolIDKabel)
+        Assert.Equal(7, gelesen.MinusPolIDKabel)
+        Assert.Equal(New PointF(2.5F, 1.2F), gelesen.Location_m)
+        Assert.Equal(New SizeF(120, 80), gelesen.Size)
+    End Sub
+
+    ' A chimney 1 m x 1 m, 1.5 m high, at 2 m / 1 m on the roof is saved with the drawing under its
+    ' own type and read back as the same kind of obstacle with the same corners and height.
+    <Fact>
+    Public Sub Dachzeichnung_MitKamin_SpeichernUndLesen()
+        Dim zeichnung As Dachzeichnung = Dach()
+        Dim kamin As New KaminEckig(7, "Kamin", Nothing, False, 2D, 1D, 1D, 1D, 1.5D, 180D, False)
+        zeichnung.ListeDachobjekte = New List(Of Dachobjekt) From {kamin}
+
+        Dim gelesen As Dachzeichnung = Lesen(Speichern(zeichnung))
+
+        Assert.Equal(1, gelesen.ListeDachobjekte.Count)
+        Dim gelesenerKamin As KaminEckig = Assert.IsType(Of KaminEckig)(gelesen.ListeDachobjekte(0))
+        Assert.Equal(1.5D, gelesenerKamin.h_Hoehe_m)
+        Assert.Equal(kamin.ListeEckpunkteVonLinksUnten_m, gelesenerKamin.ListeEckpunkteVonLinksUnten_m)
+    End Sub
+
 End Class

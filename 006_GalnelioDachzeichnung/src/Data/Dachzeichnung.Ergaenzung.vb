@@ -59,8 +59,6 @@ Partial Class Dachzeichnung
         End Using
     End Sub
 
-    Public Property Hoehe_m As Object
-
     Public Property AusrichtungIgnorieren As Boolean
 
     Public Property Dachgroesse As Object
@@ -71,8 +69,6 @@ Partial Class Dachzeichnung
     Public Function IstModulVerschaltungMoeglich() As Boolean
         Return Me.ListePVModule IsNot Nothing AndAlso Me.ListePVModule.Count > 0
     End Function
-
-    Public Property ModulNeigung_Grad As Object
 
     Public Property BaseModulAbmessung_m As SizeF
 
@@ -211,6 +207,23 @@ Partial Class Dachzeichnung
     Public Property pvConfig As Object
 
     Public Property istBlechdach As Boolean
+
+    ''' <summary>The drawing's height in m (Hoehe_mm / 1000).</summary>
+    Public Property Hoehe_m As Decimal
+        Get
+            Return CDec(Me.Hoehe_mm) / 1000D
+        End Get
+        Set(ByVal value As Decimal)
+            Me.Hoehe_mm = CInt(value * 1000D)
+        End Set
+    End Property
+
+    ''' <summary>The modules' own tilt in degrees (getModulNeigung_grad(True)).</summary>
+    Public ReadOnly Property ModulNeigung_Grad As Integer
+        Get
+            Return Me.getModulNeigung_grad(True)
+        End Get
+    End Property
 
 End Class
 

@@ -6,5 +6,11 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         private void InitializeComponent()
         {
         }
+
+        /// <summary>Auszahlung der Variante, wie sie der Kreditkonditionen-Editor einträgt</summary>
+        public decimal Auszahlung { get; set; }
+
+        /// <summary>Darlehenssumme der Variante</summary>
+        public decimal Darlehenssumme { get; set; }
     }
 }
