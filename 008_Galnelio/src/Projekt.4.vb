@@ -285,13 +285,13 @@ Partial Public Class Projekt
     ''' <summary>
     ''' Release prefix defaults to DE for a new project.
     ''' </summary>
-    Private m_LaenderFreigabePraefix As Laenderprefix = Laenderprefix.DE
+    Private m_LaenderFreigabePraefix As Galnelio.Typ.Laenderprefix = Galnelio.Typ.Laenderprefix.DE
 
-    Public Property LaenderFreigabePraefix() As Laenderprefix
+    Public Property LaenderFreigabePraefix() As Galnelio.Typ.Laenderprefix
         Get
             Return m_LaenderFreigabePraefix
         End Get
-        Set(ByVal value As Laenderprefix)
+        Set(ByVal value As Galnelio.Typ.Laenderprefix)
             m_LaenderFreigabePraefix = value
         End Set
     End Property
