@@ -1,6 +1,3 @@
-Imports System.Xml
-Imports System.Xml.Serialization
-
 Namespace Galnelio.Typ
 
     ''' <summary>
@@ -9,92 +6,23 @@ Namespace Galnelio.Typ
     ''' </summary>
     <DebuggerDisplay("{TextKey}")>
     Public Class Materialart
-        Implements IXmlSerializable
+        Inherits Base
 
         Public Shared ALUMINIUM As New Materialart("Materialart_ALUMINIUM")
         Public Shared STAHL As New Materialart("Materialart_STAHL")
 
-        Private m_TextKey As String
-
         Public Sub New()
-            m_TextKey = String.Empty
+            MyBase.New()
         End Sub
 
         Public Sub New(ByVal p_TextKey As String)
-            m_TextKey = p_TextKey
+            MyBase.New(p_TextKey)
         End Sub
 
-        Public Property TextKey() As String
-            Get
-                Return m_TextKey
-            End Get
-            Set(ByVal value As String)
-                m_TextKey = value
-            End Set
-        End Property
 
         Public Function Copy() As Materialart
-            Return New Materialart(m_TextKey)
+            Return New Materialart(Me.TextKey)
         End Function
-
-        Public Overrides Function Equals(ByVal p_obj As Object) As Boolean
-            Return Materialart.Equals(Me, TryCast(p_obj, Materialart))
-        End Function
-
-        Public Overloads Shared Function Equals(ByVal objA As Materialart, ByVal objB As Materialart) As Boolean
-            If objA Is objB Then Return True
-            If objA Is Nothing OrElse objB Is Nothing Then Return False
-            Return objA.m_TextKey = objB.m_TextKey
-        End Function
-
-        Public Overrides Function GetHashCode() As Integer
-            If m_TextKey Is Nothing Then Return 0
-            Return m_TextKey.GetHashCode()
-        End Function
-
-        Public Shared Operator =(ByVal p_objA As Materialart, ByVal p_objB As Materialart) As Boolean
-            Return Materialart.Equals(p_objA, p_objB)
-        End Operator
-
-        Public Shared Operator <>(ByVal p_objA As Materialart, ByVal p_objB As Materialart) As Boolean
-            Return Not Materialart.Equals(p_objA, p_objB)
-        End Operator
-
-        Public Overrides Function ToString() As String
-            Return Galnelio.Sprache.Sprache.getText(m_TextKey)
-        End Function
-
-        Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements IXmlSerializable.GetSchema
-            Return Nothing
-        End Function
-
-        ''' <summary>
-        ''' Liest das Element TextKey; andere Kindelemente werden übersprungen.
-        ''' </summary>
-        Public Sub ReadXml(ByVal reader As XmlReader) Implements IXmlSerializable.ReadXml
-            If reader.IsEmptyElement Then
-                reader.ReadElementString()
-                Return
-            End If
-            Dim l_element_name As String = reader.LocalName
-            reader.ReadStartElement(l_element_name)
-            Do Until reader.LocalName = l_element_name And reader.NodeType = XmlNodeType.EndElement
-                If reader.NodeType = XmlNodeType.Element Then
-                    If reader.LocalName = "TextKey" Then
-                        m_TextKey = reader.ReadElementString()
-                    Else
-                        reader.Skip()
-                    End If
-                ElseIf Not reader.Read() Then
-                    Return
-                End If
-            Loop
-            reader.ReadEndElement()
-        End Sub
-
-        Public Sub WriteXml(ByVal writer As XmlWriter) Implements IXmlSerializable.WriteXml
-            writer.WriteElementString("TextKey", m_TextKey)
-        End Sub
 
     End Class
 
