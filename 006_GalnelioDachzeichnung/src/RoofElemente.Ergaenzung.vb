@@ -74,7 +74,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property BauelementEbene As Object
+    Private m_BauelementEbene As Bildebene
+
+    ''' <summary>Bildebene BauelementEbene, bei Bedarf angelegt.</summary>
+    Public Property BauelementEbene As Bildebene
+        Get
+            If m_BauelementEbene Is Nothing Then m_BauelementEbene = New Bildebene(Me)
+            Return m_BauelementEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_BauelementEbene = value
+        End Set
+    End Property
 
     Public Property BefestigungsBreite As Single
 
@@ -162,7 +173,18 @@ Partial Public Class RoofElemente
 
     Public Property DachDaten As Object
 
-    Public Property DachEbene As Object
+    Private m_DachEbene As Bildebene
+
+    ''' <summary>Bildebene DachEbene, bei Bedarf angelegt.</summary>
+    Public Property DachEbene As Bildebene
+        Get
+            If m_DachEbene Is Nothing Then m_DachEbene = New Bildebene(Me)
+            Return m_DachEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_DachEbene = value
+        End Set
+    End Property
 
     Public Property DachHoehe_mm As Single
 
@@ -209,13 +231,45 @@ Partial Public Class RoofElemente
     Public Sub DrawnDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>Die Bildebene des Daches (PictureBoxDach).</summary>
     Public Property Ebene_Dach As PictureBox
+        Get
+            Return Me.PictureBoxDach
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxDach = value
+        End Set
+    End Property
 
+    Private m_EbeneModule As Bildebene
+
+    ''' <summary>Die Bildebene der Module, bei Bedarf angelegt.</summary>
     Public Property Ebene_Module As PictureBox
+        Get
+            If m_EbeneModule Is Nothing Then m_EbeneModule = New Bildebene(Me)
+            Return m_EbeneModule
+        End Get
+        Set(ByVal value As PictureBox)
+            m_EbeneModule = TryCast(value, Bildebene)
+        End Set
+    End Property
 
+    ''' <summary>Die Bildebene der Verschattung (PictureBoxSchatten).</summary>
     Public Property Ebene_Verschattung As PictureBox
+        Get
+            Return Me.PictureBoxSchatten
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxSchatten = value
+        End Set
+    End Property
 
-    Public Property EbenenGroesse As PictureBox
+    ''' <summary>Groesse der Bildebenen: die ganze (auch gescrollte) Zeichenflaeche.</summary>
+    Public ReadOnly Property EbenenGroesse As Size
+        Get
+            Return Me.DisplayRectangle.Size
+        End Get
+    End Property
 
 
     Public Property EmpiricalWidth As Single
@@ -273,8 +327,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function GetEbenenRegion(ByVal p1 As Object) As Region
-        Return Nothing
+    ''' <summary>Die Region in Koordinaten der Bildebenen; diese liegen bei (0, 0) der Zeichenflaeche.</summary>
+    Public Function GetEbenenRegion(ByVal p_Region As Region) As Region
+        Return p_Region
     End Function
 
     Public Function GetEinspeisung(ByVal p1 As Object) As Object
@@ -339,7 +394,15 @@ Partial Public Class RoofElemente
 
     Public Property HintergrundbildZoomProzent As Single
 
+    ''' <summary>Die Bildebene des Hintergrunds (PictureBoxHintergrund).</summary>
     Public Property Hintergrundebene As PictureBox
+        Get
+            Return Me.PictureBoxHintergrund
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxHintergrund = value
+        End Set
+    End Property
 
     Public Property HoeheInMM As Single
 
@@ -410,7 +473,18 @@ Partial Public Class RoofElemente
     Public Property KontaktverbindungRect As RectangleF
 
 
-    Public Property Koordinatenebene As Object
+    Private m_Koordinatenebene As Bildebene
+
+    ''' <summary>Bildebene Koordinatenebene, bei Bedarf angelegt.</summary>
+    Public Property Koordinatenebene As Bildebene
+        Get
+            If m_Koordinatenebene Is Nothing Then m_Koordinatenebene = New Bildebene(Me)
+            Return m_Koordinatenebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Koordinatenebene = value
+        End Set
+    End Property
 
     Public Property Laenge_m_Real As Single
 
@@ -446,7 +520,18 @@ Partial Public Class RoofElemente
 
     Public Property MassstabY As Object
 
-    Public Property Massstabebene As Object
+    Private m_Massstabebene As Bildebene
+
+    ''' <summary>Bildebene Massstabebene, bei Bedarf angelegt.</summary>
+    Public Property Massstabebene As Bildebene
+        Get
+            If m_Massstabebene Is Nothing Then m_Massstabebene = New Bildebene(Me)
+            Return m_Massstabebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Massstabebene = value
+        End Set
+    End Property
 
     Public Property MausAbsolutPosition As Object
 
@@ -564,7 +649,18 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Property PunktEbene As Object
+    Private m_PunktEbene As Bildebene
+
+    ''' <summary>Bildebene PunktEbene, bei Bedarf angelegt.</summary>
+    Public Property PunktEbene As Bildebene
+        Get
+            If m_PunktEbene Is Nothing Then m_PunktEbene = New Bildebene(Me)
+            Return m_PunktEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_PunktEbene = value
+        End Set
+    End Property
 
     Public Property Rahmenbreite_cm As Single
 
@@ -758,7 +854,18 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Property SpurEbene As Object
+    Private m_SpurEbene As Bildebene
+
+    ''' <summary>Bildebene SpurEbene, bei Bedarf angelegt.</summary>
+    Public Property SpurEbene As Bildebene
+        Get
+            If m_SpurEbene Is Nothing Then m_SpurEbene = New Bildebene(Me)
+            Return m_SpurEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_SpurEbene = value
+        End Set
+    End Property
 
     Public Property SpurLayer As Object
 
@@ -868,7 +975,18 @@ Partial Public Class RoofElemente
 
     Public Property ZeichenLayer As Object
 
-    Public Property Zeichenebene As Object
+    Private m_Zeichenebene As Bildebene
+
+    ''' <summary>Bildebene Zeichenebene, bei Bedarf angelegt.</summary>
+    Public Property Zeichenebene As Bildebene
+        Get
+            If m_Zeichenebene Is Nothing Then m_Zeichenebene = New Bildebene(Me)
+            Return m_Zeichenebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Zeichenebene = value
+        End Set
+    End Property
 
     Public Property Zeichenflaeche As Object
 
@@ -2830,5 +2948,72 @@ Partial Public Class RoofElemente
         UpdatePVModulZusammengehoerigeListe()
         res_InstanceCreateModulliste(RectangleF.Empty)
     End Sub
+
+    ''' <summary>
+    ''' Eine Bildebene der Zeichnung: ein Bild in der Groesse der Zeichenflaeche, auf das ueber
+    ''' Graphics gezeichnet wird, mit Hintergrundfarbe und einem Bereich, auf den beschnitten wird.
+    ''' </summary>
+    Public Class Bildebene
+        Inherits PictureBox
+
+        Private m_Graphics As Graphics
+        Private m_Bereich As Region
+
+        Public Property Hintergrundfarbe As Color = Color.Transparent
+
+        Public Sub New(ByVal p_Zeichenflaeche As Control)
+            Me.Location = New Point(0, 0)
+            Me.Size = If(p_Zeichenflaeche Is Nothing, New Size(1, 1), p_Zeichenflaeche.ClientSize)
+            Me.BackColor = Color.Transparent
+        End Sub
+
+        Public Property Groesse As Size
+            Get
+                Return Me.Size
+            End Get
+            Set(ByVal value As Size)
+                If value <> Me.Size Then
+                    Me.Size = value
+                    Me.NeuesBild()
+                End If
+            End Set
+        End Property
+
+        Public Property Bereich As Region
+            Get
+                Return m_Bereich
+            End Get
+            Set(ByVal value As Region)
+                m_Bereich = value
+                If m_Graphics IsNot Nothing AndAlso value IsNot Nothing Then m_Graphics.Clip = value
+            End Set
+        End Property
+
+        ''' <summary>Grafik des Bildes der Ebene; das Bild wird bei Bedarf in der Groesse der Ebene angelegt.</summary>
+        Public Shadows ReadOnly Property Graphics As Graphics
+            Get
+                If m_Graphics Is Nothing Then Me.NeuesBild()
+                Return m_Graphics
+            End Get
+        End Property
+
+        Private Sub NeuesBild()
+            If m_Graphics IsNot Nothing Then m_Graphics.Dispose()
+            Dim altesBild As Image = Me.Image
+            Me.Image = New Bitmap(System.Math.Max(1, Me.Width), System.Math.Max(1, Me.Height))
+            If altesBild IsNot Nothing Then altesBild.Dispose()
+            m_Graphics = System.Drawing.Graphics.FromImage(Me.Image)
+            If m_Bereich IsNot Nothing Then m_Graphics.Clip = m_Bereich
+            m_Graphics.Clear(Me.Hintergrundfarbe)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso m_Graphics IsNot Nothing Then
+                m_Graphics.Dispose()
+                m_Graphics = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
 
 End Class
