@@ -29,7 +29,13 @@ Partial Public Class RoofElemente
 
     Public Property AnzahlGetauschterModule As Integer
 
-    Public Property AnzahlMakierterModule As Integer
+    ''' <summary>Zahl der markierten (ausgewaehlten) Module.</summary>
+    Public ReadOnly Property AnzahlMakierterModule As Integer
+        Get
+            If m_ListePVModule Is Nothing Then Return 0
+            Return m_ListePVModule.FindAll(Function(modul As Controls.PVModul) modul.Selected).Count
+        End Get
+    End Property
 
     Public Property AnzahlSelektierteAnschlussDosen As Integer
 
@@ -220,7 +226,12 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
+    ''' <summary>Hebt die Markierung aller Modulfelder auf.</summary>
     Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            feld.Markiert = False
+        Next
+        Me.Invalidate()
     End Sub
 
 
@@ -435,8 +446,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function IstBlechdach(ByVal p1 As Object) As Boolean
-        Return False
+    ''' <summary>True, wenn die Dachkonstruktion der Zeichnung ein Blechdach ist.</summary>
+    Public Function IstBlechdach(ByVal p_DatenDachzeichnung As Data.Dachzeichnung) As Boolean
+        Return p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH
     End Function
 
 
@@ -500,9 +512,10 @@ Partial Public Class RoofElemente
     Public Sub MakierteModuleSortieren()
     End Sub
 
-    Public Function MakierungModuleEinzelneAufheben() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Hebt die Markierung aller einzeln markierten Module auf.</summary>
+    Public Sub MakierungModuleEinzelneAufheben()
+        Me.DeselectAllSelectedModule()
+    End Sub
 
     Public Property ManuellesKabel As Object
 
@@ -548,6 +561,7 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub ModulFieldAbwählen()
+        Me.DeselectAllModulFields()
     End Sub
 
     Public Property ModulID As Integer
@@ -605,7 +619,11 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Die ModulID ist der Index des Moduls in der Liste: nach dem Entfernen wird neu nummeriert.</summary>
     Public Sub NeuNummerierenModule()
+        For i As Integer = 0 To m_ListePVModule.Count - 1
+            m_ListePVModule(i).ModulID = i
+        Next
     End Sub
 
 
@@ -779,7 +797,12 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Markiert alle Modulfelder.</summary>
     Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            feld.Markiert = True
+        Next
+        Me.Invalidate()
     End Sub
 
 
@@ -1062,7 +1085,12 @@ Partial Public Class RoofElemente
 
     Public Property anzahlModuleInReihe As Integer
 
-    Public Property anzahlSelektierteModule As Integer
+    ''' <summary>Zahl der ausgewaehlten Module.</summary>
+    Public ReadOnly Property anzahlSelektierteModule As Integer
+        Get
+            Return Me.AnzahlMakierterModule
+        End Get
+    End Property
 
 
     Public Sub berechneZusammengefassteModulfelder()
@@ -1117,13 +1145,17 @@ Partial Public Class RoofElemente
 
     Public Property decAnschlussDoseAbstandDurchmesser As Single
 
+    ''' <summary>Entfernt alle Modulfelder mit ihren Modulen.</summary>
     Public Sub deleteAllModulFields()
+        Me.DeleteAllModule()
     End Sub
 
 
 
 
+    ''' <summary>Entfernt die ausgewaehlten Module.</summary>
     Public Sub deleteSelectetModulField()
+        Me.DeleteAllSelectedModule()
     End Sub
 
 
