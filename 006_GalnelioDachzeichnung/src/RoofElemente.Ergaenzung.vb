@@ -954,30 +954,63 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>Kabel als gespiegeltes L: vom Minuspol der ersten Dose waagrecht bis unter/ueber den Pluspol der zweiten, dann senkrecht zu ihm.</summary>
+    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(plus.X, minus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>
+    ''' Legt das Kabel mit den Punkten an, nimmt es in die Kabelliste auf und schliesst es an den
+    ''' Minuspol der ersten und den Pluspol der zweiten Dose an, wie die uebrigen Varianten.
+    ''' </summary>
+    Private Sub KabelZwischenDosenAnlegen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_Punkte As List(Of PointF), ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), p_Punkte, Me, New Decimal(Me.Width / 2.0F + Me.Left),
+                                          New Decimal(Me.Width / 2.0F + Me.Top), New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
+                                          p_AnlegeArtDesKabels, enumFormDesKabels.Linie)
+        Me.listeKabel.Add(myKabel)
+        Call p_AnschlussDoseModul1.LoetpunktAnschliessen_Minus1(myKabel.guid)
+        Call p_AnschlussDoseModul2.LoetpunktAnschliessen_Plus1(myKabel.guid)
+    End Sub
+
+    ''' <summary>Kabel als L: vom Minuspol der ersten Dose senkrecht auf die Hoehe des Pluspols der zweiten, dann waagrecht zu ihm.</summary>
+    Public Sub VerbindungLErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(minus.X, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
     End Sub
 
-    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    ''' <summary>Dosen in einer Spalte mit Abstand: senkrechte Linie vom Minus- zum Pluspol.</summary>
+    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicherStrang As Boolean, ByVal p_Abstand As Decimal, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.VerbindungZwischenMinusUndPlusPolAlsSenkrechteLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
     End Sub
 
 
-    Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>Kabel quer: auf gerader Linie vom Minuspol der ersten zum Pluspol der zweiten Dose.</summary>
+    Public Sub VerbindungQuerErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {p_AnschlussDoseModul1.Loetpunkt_Minus1, p_AnschlussDoseModul2.Loetpunkt_Plus1}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
     End Sub
 
 
-    Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>
+    ''' Kabel zur Mitte: vom Minuspol der ersten Dose waagrecht bis zur Mitte zwischen beiden Polen,
+    ''' dort senkrecht auf die Hoehe des Pluspols und waagrecht zu ihm.
+    ''' </summary>
+    Public Sub VerbindungZurMitteErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Dim mitteX As Single = (minus.X + plus.X) / 2.0F
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(mitteX, minus.Y), New PointF(mitteX, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Property VerblechungOffsetLinks As Single

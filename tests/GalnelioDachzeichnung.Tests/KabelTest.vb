@@ -1,0 +1,42 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
+Imports Xunit
+
+Public Class KabelTest
+
+    ' Two junction boxes, the minus pole of the first at (100, 50), the plus pole of the second at
+    ' (300, 200). An L-shaped cable goes down from the minus pole to the plus pole's height and
+    ' then across: (100, 50), (100, 200), (300, 200); the mirrored L goes across first: (100, 50),
+    ' (300, 50), (300, 200). Both cables land in the drawing's cable list.
+    <Fact>
+    Public Sub KabelAlsLUndGespiegeltesL_Verlauf()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As New Data.Dachzeichnung()
+            daten.ListeDachEckpunkte = New List(Of Data.RoofPoint) From {
+                New Data.RoofPoint(0, "", New PointF(0, 0)),
+                New Data.RoofPoint(1, "", New PointF(10000, 0)),
+                New Data.RoofPoint(2, "", New PointF(10000, 6000)),
+                New Data.RoofPoint(3, "", New PointF(0, 6000))}
+            dach.DatenZeichnung = daten
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(1000, 600)
+            Dim zeichnung As RoofElemente = dach.RoofElemente1
+            zeichnung.listeKabel = New List(Of Controls.Kabel)()
+
+            Dim dose1 As New Controls.AnschlussDosePVModul()
+            dose1.PosMinusPol = New Point(100, 50)
+            Dim dose2 As New Controls.AnschlussDosePVModul()
+            dose2.PosPlusPol = New Point(300, 200)
+
+            zeichnung.VerbindungLErzeugen(dose1, dose2, enumAnlegeArtDesKabels.Automatisch)
+            Assert.Equal(New PointF() {New PointF(100, 50), New PointF(100, 200), New PointF(300, 200)}, zeichnung.listeKabel(0).listeVerlaufKabel.ToArray())
+
+            zeichnung.VerbindungGespiegeltesLErzeugen(dose1, dose2, enumAnlegeArtDesKabels.Automatisch)
+            Assert.Equal(New PointF() {New PointF(100, 50), New PointF(300, 50), New PointF(300, 200)}, zeichnung.listeKabel(1).listeVerlaufKabel.ToArray())
+            Assert.Equal(2, zeichnung.listeKabel.Count)
+        End Using
+    End Sub
+
+End Class
