@@ -222,9 +222,14 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' Entfernt die Schatten der Modulreihen mit der ShadyID. Eine ShadyID ohne Index
+    ''' ("id_PVModulRow_5") steht fuer alle Reihen des Feldes ("id_PVModulRow_5_0", "id_PVModulRow_5_1" ...).
+    ''' </summary>
+    Public Sub DeleteVerschattungPVModul(ByVal p_ShadyID As String)
+        If m_arrSchatten Is Nothing Then Exit Sub
+        m_arrSchatten.RemoveAll(Function(schatten As Data.Shadow) schatten.ShadyID = p_ShadyID OrElse (schatten.ShadyID IsNot Nothing AndAlso schatten.ShadyID.StartsWith(p_ShadyID & "_")))
+    End Sub
 
     ''' <summary>Hebt die Markierung aller Modulfelder auf.</summary>
     Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
@@ -362,8 +367,12 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetPVModulRow(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Die ID des Modulfeldes (und damit seiner Modulreihen), in dem das Modul mit der ID liegt; -1, wenn keines.</summary>
+    Public Function GetPVModulRow(ByVal p_ModulID As Integer) As Integer
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            If feld.arrPVmodule IsNot Nothing AndAlso feld.arrPVmodule.Contains(p_ModulID) Then Return feld.ID
+        Next
+        Return -1
     End Function
 
 
