@@ -66,7 +66,7 @@ Partial Public Module ModPVscout
             If listeWR.Exists(Function(wr) wr.MoeglicheKombinationsTypen.Contains(EntscheidungErweitert.JA) OrElse wr.MoeglicheKombinationsTypen.Contains(EntscheidungErweitert.GEMISCHT)) Then
                 ' DC disconnectors are enabled as soon as any inverter in the list allows the JA
                 ' or GEMISCHT combination type.
-                CType(uebergabeParameterKombinationen.UebergabeParameterVerschaltungen, UebergabeParameter_getVerschaltungen).m_DCFreischaterVerwenden = True
+                CType(uebergabeParameterKombinationen.Uebergabe_getVerschaltungen, UebergabeParameter_getVerschaltungen).m_DCFreischaterVerwenden = True
             End If
 
             Dim bBegrenzungVerwenden As Boolean = True

@@ -91,7 +91,7 @@ Partial Public Class Projekt
     ''' <summary>
     ''' The connection comes from the database lookup by connection point and plug alone.
     ''' </summary>
-    Private Shared Function getVerbindung(ByVal p_StrangDC As Strang, ByVal p_EckenWRDC As Anschluss, ByVal p_EckenWR As Stecker) As Galnelio.Typ.Kabelverbindung
+    Private Shared Function getVerbindung(ByVal p_EckenWRDC As Anschluss, ByVal p_EckenWR As Stecker) As Galnelio.Artikel.Verbindung
         Return ModPVscout.getVerbindungAusDB(p_EckenWRDC, p_EckenWR)
     End Function
 

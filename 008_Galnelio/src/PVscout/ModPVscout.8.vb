@@ -43,7 +43,7 @@ Partial Public Module ModPVscout
 		' Total DC power in watts over all roofs, e.g. 2 roofs × 30 modules × 400 W = 24000 W.
 		Dim p_GesamtleistungWatt As Double = 0
 		For Each p_DachInfo As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo In getDachInfoListe()
-			p_GesamtleistungWatt += CDbl(p_DachInfo.AnzahlModule * p_DachInfo.PVModul.Leistung)
+			p_GesamtleistungWatt += CDbl(p_DachInfo.AnzahlModule * p_DachInfo.IPVModul.Leistung)
 		Next
 
 		Dim p_MaxAnzahlGleicherModulanzahlen As Integer = 3

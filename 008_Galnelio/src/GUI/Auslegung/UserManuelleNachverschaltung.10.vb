@@ -35,22 +35,22 @@ Namespace GUI.Auslegung
 
             ' The variant list is built from this one inverter only, so the storage check below
             ' looks at the edited wiring alone.
-            CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante = ModPVscout.getAuslegungsVarianteList(listWR)
+            CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante = ModPVscout.getAuslegungsVarianteList(listWR)
 
 
-            If CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante IsNot Nothing Then
+            If CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante IsNot Nothing Then
 
                 ' The DC optimizer search is set up only for storage variants. Otherwise the
                 ' parameters stay as ModPVscout returned them.
-                If CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante.ContainsValue(Galnelio.Auslegung.Enum.AuslegungsVariante.Speicher) Then
+                If CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante.ContainsValue(Galnelio.Auslegung.Enum.AuslegungsVariante.Speicher) Then
 
 
-                    CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_getDCOptimierer = New Galnelio.Auslegung.Module.Suche.DCOptimierer(ModPVscout.DCOptimierer)
+                    CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_getDCOptimierer = New Galnelio.Auslegung.Module.Suche.DCOptimierer(ModPVscout.DCOptimierer)
 
 
                     If ModPVscout.g_projekt.Elektrik IsNot Nothing AndAlso ModPVscout.g_projekt.Elektrik.DCOptimiererTyp IsNot Nothing Then
 
-                        CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_listeVonDCOptmierer = ModPVscout.getElektrikIDCOptimierer(CType(ModPVscout.g_projekt.Elektrik.DCOptimiererTyp, Galnelio.Typ.SolarEdgeDCOptimizertyp))
+                        CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_listeVonDCOptmierer = ModPVscout.getElektrikIDCOptimierer(CType(ModPVscout.g_projekt.Elektrik.DCOptimiererTyp, Galnelio.Typ.SolarEdgeDCOptimizertyp))
 
                         ' Both search limits grow tenfold only when the project names an optimizer
                         ' type. For example, a limit of 50 becomes 500.
@@ -62,7 +62,7 @@ Namespace GUI.Auslegung
 
                         ' Without project electrics or an optimizer type, the search falls back to
                         ' optimizer type P and keeps the normal limits.
-                        CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_listeVonDCOptmierer = ModPVscout.getElektrikIDCOptimierer(Galnelio.Typ.SolarEdgeDCOptimizertyp.P)
+                        CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_listeVonDCOptmierer = ModPVscout.getElektrikIDCOptimierer(Galnelio.Typ.SolarEdgeDCOptimizertyp.P)
 
                     End If
 
@@ -73,7 +73,7 @@ Namespace GUI.Auslegung
 
             ' The slot is overwritten before the check below, so on failure tmp_Kombination holds
             ' Nothing at this index.
-            tmp_Kombination.getVerschaltungen(False)(indexVerschaltung) = Galnelio.Auslegung.Module.VerschaltungNeuBerechnen.getVerschaltungenMitZubehoer(tmp_Verschaltung, ModPVscout.getElektrikIModulverteiler(), ModPVscout.getElektrikIVerbindung(), ModPVscout.getElektrikIFreischalter(), Nothing, 0, False, 0, 0, False, Nothing, tmp_Verschaltung_Funktionen, CType(para_get_Verschaltungen.ParameterVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen), New Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.AuslegungCancel())
+            tmp_Kombination.getVerschaltungen(False)(indexVerschaltung) = Galnelio.Auslegung.Module.VerschaltungNeuBerechnen.getVerschaltungenMitZubehoer(tmp_Verschaltung, ModPVscout.getElektrikIModulverteiler(), ModPVscout.getElektrikIVerbindung(), ModPVscout.getElektrikIFreischalter(), Nothing, 0, False, 0, 0, False, Nothing, tmp_Verschaltung_Funktionen, CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen), New Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.AuslegungCancel())
 
 
             If tmp_Kombination.getVerschaltungen(False)(indexVerschaltung) Is Nothing Then

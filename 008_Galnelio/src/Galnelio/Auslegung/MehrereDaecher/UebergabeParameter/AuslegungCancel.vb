@@ -1,0 +1,10 @@
+Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
+
+    ''' <summary>
+    ''' Abbruchsignal, das einer Auslegungsrechnung mitgegeben wird.
+    ''' </summary>
+    Public Class AuslegungCancel
+
+    End Class
+
+End Namespace
