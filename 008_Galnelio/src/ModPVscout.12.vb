@@ -41,7 +41,7 @@ Partial Public Module ModPVscout
     ''' <summary>
     ''' Projektdaten in die Kundendaten des Projekts übertragen
     ''' </summary>
-    Private Sub g_dlgMain_UserProjektdaten_ProjektDatenZuKundenDaten(ByVal p_sender As Object, ByVal p_Projektdaten As Kontakt.IKontaktPerson)
+    Private Sub g_dlgMain_UserProjektdaten_ProjektDatenZuKundenDaten(ByVal p_sender As Object, ByVal p_Projektdaten As Kontakt.Kontakt)
 
         ' Without data the customer record stays unchanged.
         If p_Projektdaten Is Nothing Then Exit Sub
@@ -49,10 +49,10 @@ Partial Public Module ModPVscout
         If g_projekt.KundenDaten Is Nothing Then
             g_projekt.KundenDaten = New Kontakt.Kundendaten
         End If
-        g_projekt.KundenDaten.uebernehmeKontaktPerson(p_Projektdaten)
+        g_projekt.KundenDaten.setKontakt(p_Projektdaten)
 
         ' The argument must be a Kontakt.Projektdaten, otherwise DirectCast throws, even though
-        ' the parameter accepts any IKontaktPerson.
+        ' the parameter accepts any Kontakt.
         If DirectCast(p_Projektdaten, Kontakt.Projektdaten) IsNot Nothing Then
             ' A Nothing street leaves the customer's existing street in place.
             If DirectCast(p_Projektdaten, Kontakt.Projektdaten).Strasse IsNot Nothing Then
