@@ -167,7 +167,7 @@ Partial Module ModPVscout
 
 #Region "Lieferanten"
     Public Function getLaenderPraefix() As Laenderprefix
-        Return (g_projekt.LandPrefix)
+        Return (g_projekt.LaenderFreigabePraefix)
     End Function
 
 
@@ -319,7 +319,7 @@ Partial Module ModPVscout
         '''''''''''''''''''''''''''''''''''''''''
         'Standort & Stammdaten setzen
         '''''''''''''''''''''''''''''''''''''''''
-        g_projekt.setLandPrefix(g_projekt.Standort.LandPrefix)
+        g_projekt.LaenderFreigabePraefix = g_projekt.Standort.LandPrefix
 
         g_projekt.setManuelleLasteingabe(pManuelleLasteingabe)
 
