@@ -102,7 +102,15 @@ Partial Class PVModul
 
     Public Property Moduldaten As Object
 
+    ''' <summary>The module's drawn size, kept as its Size_cm (as Width and Height do).</summary>
     Public Property Size As System.Drawing.Size
+        Get
+            Return New Size(MyBase.Width, MyBase.Height)
+        End Get
+        Set(ByVal value As System.Drawing.Size)
+            Me.Size_cm = New SizeF(value.Width, value.Height)
+        End Set
+    End Property
 
     Public Property WechselrichterSetzen As Object
 

@@ -758,7 +758,7 @@ Namespace Data
                         While Not (p_reader.Name = l_NextErrorTextKey_EndEKT And p_reader.NodeType = XmlNodeType.EndElement)
                             If p_reader.NodeType = XmlNodeType.Element Then
                                 Select Case p_reader.Name
-                                    Case "Key"
+                                    Case "Key", "Item"
                                         ' Each key is taken as plain text; duplicate keys are kept
                                         ' as separate entries.
                                         l_ErrorTextKey = p_reader.ReadElementContentAsString()
@@ -782,6 +782,20 @@ Namespace Data
                     m_Bedarfsliste.ReadXml(p_reader)
                 Case "DruckDatenDachNotizen"
                     m_DruckDatenDachNotizen = p_reader.ReadElementContentAsString()
+                Case "AbstandErsteDachkonstruktion_cm"
+                    m_AbstandErsteDachkonstruktion_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "BreiteDachkonstruktion_cm"
+                    m_BreiteDachkonstruktion_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "AbstandDachkonstruktion_cm"
+                    m_AbstandDachkonstruktion_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "AbstandErsteHochSicke_cm"
+                    m_AbstandErsteHochSicke_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "BreiteHochSicken_cm"
+                    m_BreiteHochSicken_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "AbstandHochSicken_cm"
+                    m_AbstandHochSicken_cm = CDec(p_reader.ReadElementContentAsString())
+                Case "LaengeKabelAmModul_cm"
+                    m_LaengeKabelAmModul_cm = CDbl(p_reader.ReadElementContentAsString())
                 Case "SichtbareBreiteZiegel_cm"
                     ' Same culture-dependent CSng parsing as the margins; empty text throws.
                     m_SichtbareBreiteZiegel_cm = CSng(p_reader.ReadElementContentAsString())
