@@ -8,50 +8,46 @@ Imports Xunit
 Public Class VerschattungTest
 
     ''' <summary>
-    ''' A chimney 1 m x 1 m, 1.5 m high (plumb), standing at x 4..5 m, y 1..2 m on the roof
-    ''' (x along the eaves, y up the slope).
+    ''' The drawing of a roof 8 m x 10 m with the program's own chimney as the drawing creates it:
+    ''' 1 m x 1 m, 1.5 m high, at x 4 m, y 1 m on the roof (x along the eaves, y up the slope).
     ''' </summary>
-    Private Class Kamin
-        Implements IShady
-
-        Public Function getPoints3DAnticlockwise_m(p_HauptDachFirstHoehe_m As Double, p_HauptDachBreite_m As Double, p_HauptDachTiefe_m As Double, p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DAnticlockwise_m
-            Return {New Point3D(4, 1, 1.5), New Point3D(5, 1, 1.5), New Point3D(5, 2, 1.5), New Point3D(4, 2, 1.5)}
-        End Function
-
-        Public Function getPoints3DClockwise_m(p_HauptDachFirstHoehe_m As Double, p_HauptDachBreite_m As Double, p_HauptDachTiefe_m As Double, p_Neigung_bogenmass As Double) As Point3D() Implements IShady.getPoints3DClockwise_m
-            Return {New Point3D(4, 1, 1.5), New Point3D(4, 2, 1.5), New Point3D(5, 2, 1.5), New Point3D(5, 1, 1.5)}
-        End Function
-
-        Public Function getShadyID() As String Implements IShady.getShadyID
-            Return ModVerschattung.getShadyIDDachobjekt(1)
-        End Function
-
-        Public Function getFurtherShadyObjects() As IShady() Implements IShady.getFurtherShadyObjects
-            Return Nothing
-        End Function
-    End Class
+    Private Shared Function DachMitKamin(ByRef r_Kamin As IShady) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        Dim dach As New Galnelio.Dachzeichnung.Data.Dachzeichnung()
+        dach.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint)
+        For Each ecke_m As PointF In {New PointF(0, 0), New PointF(8, 0), New PointF(8, 10), New PointF(0, 10)}
+            Dim punkt As New Galnelio.Dachzeichnung.Data.RoofPoint(dach.ListeDachEckpunkte.Count + 1, "", New PointF(ecke_m.X * 1000, ecke_m.Y * 1000))
+            punkt.ListeEckpunkteVonLinksUnten_m.Add(ecke_m)
+            dach.ListeDachEckpunkte.Add(punkt)
+        Next
+        r_Kamin = dach.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 400, 100, 1, 1, 0, 1.5D, 0)
+        Return dach
+    End Function
 
     ' South roof (azimuth 180°) pitched 30° at 50° N, 15° E, UTC+1, at noon. The module field lies
-    ' up the slope of the chimney: x 2..7 m, y 2.8..5.8 m. The chimney top is 1.5 sin 30° = 0.75 m
-    ' up the slope and 1.5 cos 30° = 1.3 m above the roof.
+    ' up the slope of the chimney: x 2..7 m, y 2.8..5.8 m. KaminEckig gives its lower edge (y 1)
+    ' the height 1.5 m and its upper edge (y 2) 1.5 - 1 sin 30° = 1.0 m; that upper top edge
+    ' casts the shadow on the field: it lies 1.0 sin 30° = 0.5 m up the slope and
+    ' 1.0 cos 30° = 0.87 m above the roof.
     ' 21 December: sun 90 - 50 - 23.44 = 16.6° high, 46.6° over the roof plane, so the shadow
-    ' reaches 0.75 + 1.3 / tan 46.6° = 1.98 m beyond the chimney, to y = 3.98: the strip
-    ' y 2.8..3.98 over the chimney's width x 4..5 is shaded, 1.18 m² of 15 m², about 8 %.
+    ' reaches 0.5 + 0.87 / tan 46.6° = 1.32 m beyond y 2, to y = 3.32: the strip y 2.8..3.32
+    ' over the chimney's width x 4..5 is shaded, 0.52 m² of 15 m², about 3.5 %.
     ' 21 June: sun 63.4° high, 93.4° over the roof plane (just past the perpendicular), so the
-    ' shadow reaches only 0.75 - 1.3 tan 3.4° = 0.67 m, to y = 2.67, short of the field: 0 %.
+    ' shadow reaches only 0.5 - 0.87 tan 3.4° = 0.45 m, to y = 2.45, short of the field: 0 %.
     <Fact>
     Public Sub DoCalcShading_KaminVorModulfeld_DezemberMehrAlsJuni()
         Dim anteilDezember As Double = Verschattungsanteil(New Date(2026, 12, 21, 12, 0, 0))
         Dim anteilJuni As Double = Verschattungsanteil(New Date(2026, 6, 21, 12, 0, 0))
 
-        Assert.InRange(anteilDezember, 0.06, 0.1)
+        Assert.InRange(anteilDezember, 0.025, 0.045)
         Assert.Equal(0.0, anteilJuni, 3)
         Assert.True(anteilDezember > anteilJuni)
     End Sub
 
     Private Shared Function Verschattungsanteil(p_Zeitpunkt As Date) As Double
+        Dim kamin As IShady = Nothing
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = DachMitKamin(kamin)
         Dim schatten As Galnelio.Dachzeichnung.Data.Shadow = ModVerschattung.doCalcShading(1, 50, 15, 0, 0,
-            SonnenstandsalgorithmusEnum.DIN5034TEIL2, Math.PI, Math.PI / 6, 8, 10, 8, New Kamin(), p_Zeitpunkt, False)
+            SonnenstandsalgorithmusEnum.DIN5034TEIL2, Math.PI, Math.PI / 6, 8, 10, 8, kamin, p_Zeitpunkt, dach.ListeDachEckpunkte)
 
         Dim modulfeld_cm As New RectangleF(200, 280, 500, 300)
         Dim schattenAufModulen As Region = schatten.ShadowRegion_cm.Clone()
