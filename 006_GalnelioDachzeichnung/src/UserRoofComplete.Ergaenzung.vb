@@ -100,8 +100,9 @@ Partial Public Class UserRoofComplete
 
     Public Property GetNeigung As Single
 
-    Public Function GetRoofpointBrush(ByVal p1 As Object) As Brush
-        Return Nothing
+    ''' <summary>Brush of a roof point: the selected colour when its status is True, else the unselected one.</summary>
+    Public Function GetRoofpointBrush(ByVal p_Status As Object) As Brush
+        Return Me.getBrushRoofPoint(TypeOf p_Status Is Boolean AndAlso CBool(p_Status))
     End Function
 
     Public Function HoleGrundrissSatteldach() As Object
@@ -250,8 +251,9 @@ Partial Public Class UserRoofComplete
 
 
 
-    Public Function getBrushRafterpunkt(ByVal p1 As Object, ByVal p2 As Object) As Brush
-        Return Nothing
+    ''' <summary>Brush of an unselected rafter point (the caller paints selected ones red): invisible when inactive.</summary>
+    Public Function getBrushRafterpunkt(ByVal p_Active As Object, ByVal p_ClipID As Object) As Brush
+        Return Me.getBrushRafterPoint(CBool(p_Active), False)
     End Function
 
     Public Property getBrushRandbereich As Brush

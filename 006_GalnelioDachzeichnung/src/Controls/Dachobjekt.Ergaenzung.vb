@@ -46,8 +46,15 @@ Partial Class Dachobjekt
 
     Public Property Marking As Boolean
 
-    Public Function GetGraphicsPath_mm(ByVal p1 As Single, ByVal p2 As Single, ByVal p3 As Integer) As System.Drawing.Drawing2D.GraphicsPath
-        Return Nothing
+    ''' <summary>
+    ''' The obstacle's outline in mm (its points in cm times 10), moved by p_OffsetX/p_OffsetY;
+    ''' empty while the obstacle has no points.
+    ''' </summary>
+    Public Function GetGraphicsPath_mm(ByVal p_OffsetX As Single, ByVal p_OffsetY As Single, ByVal p_Rand As Integer) As System.Drawing.Drawing2D.GraphicsPath
+        Dim pfad As New System.Drawing.Drawing2D.GraphicsPath
+        If m_PointsInCM Is Nothing OrElse m_PointsInCM.Length < 3 Then Return pfad
+        pfad.AddPolygon(m_PointsInCM.Select(Function(p) New PointF(p.X * 10 + p_OffsetX, p.Y * 10 + p_OffsetY)).ToArray())
+        Return pfad
     End Function
 
     Public Property Punkte As Object
@@ -68,8 +75,9 @@ Partial Class Dachobjekt
 
     Public Property RegionPx As Object
 
-    Public Function GetRegion(ByVal p1 As Integer, ByVal p2 As Integer) As Object
-        Return Nothing
+    ''' <summary>The area the obstacle covers (its outline in mm, moved by the offsets).</summary>
+    Public Function GetRegion(ByVal p_OffsetX As Integer, ByVal p_OffsetY As Integer) As Region
+        Return New Region(Me.GetGraphicsPath_mm(p_OffsetX, p_OffsetY, 0))
     End Function
 
     Public Property Size As Object
