@@ -29,7 +29,12 @@ Partial Class AnschlussDosePVModul
 
     Public Property ModulPosition As System.Drawing.Point
 
-    Public Property Size As Object
+    ''' <summary>The box's size in mm (as its position, positionInMM).</summary>
+    Public ReadOnly Property Size As SizeF
+        Get
+            Return m_sizeInMM
+        End Get
+    End Property
 
     Public Property KabelelementPlus As Object
 

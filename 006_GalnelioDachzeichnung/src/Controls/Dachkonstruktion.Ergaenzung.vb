@@ -80,11 +80,27 @@ Partial Class Dachkonstruktion
 
     Public Property getUntererSchnittPunkt_cm As Integer
 
+    ''' <summary>The element's running number, which the drawing gives it as its ID.</summary>
     Public Property Nr As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
 
     Public Property Sichtbar As Boolean
 
+    ''' <summary>
+    ''' Lays out the element's extent from its position and size as the drawing gave them:
+    ''' Left_mm/Right_mm are its left and right edge, mWidth_mm/mHeight_mm its size.
+    ''' </summary>
     Public Sub Berechnen()
+        Me.Left_mm = m_Position_cm.X
+        Me.Right_mm = m_Position_cm.X + Me.Size_cm.Width
+        Me.mWidth_mm = Me.Size_cm.Width
+        Me.mHeight_mm = Me.Size_cm.Height
     End Sub
 
     Public Property Left_mm As Single

@@ -301,8 +301,9 @@ Partial Class PVModul
     Public Sub setRasterWerte(ByVal p1 As Object)
     End Sub
 
-    Public Function getPosiAufLeinwand() As Object
-        Return Nothing
+    ''' <summary>The module's upper left corner on the drawing in mm (its PositionInMM).</summary>
+    Public Function getPosiAufLeinwand() As PointF
+        Return New PointF(Me.PositionInMM.X, Me.PositionInMM.Y)
     End Function
 
     Public Property FortlaufendeNummer As Integer
