@@ -17,7 +17,9 @@ Partial Class Roofpoint
 
     Public Property gehoertZuSelectedRoofElement As Boolean
 
+    ''' <summary>Removes this point from the roof outline (its RoofPointId is its index there).</summary>
     Public Sub loeschen()
+        If Me.parentRoofElemente IsNot Nothing Then Me.parentRoofElemente.RemoveRoofPoint(Me.RoofPointId)
     End Sub
 
     Public Property SquareSide As Single
