@@ -46,6 +46,10 @@ Public Class UserRoofCompleteTest
                 Assert.Equal(daten.ListeDachEckpunkte(i).DirektePosition_mm, gespeichert.ListeDachEckpunkte(i).DirektePosition_mm)
             Next
             Assert.Equal(6, gespeichert.ListePVModule.Count)
+            ' Each saved module spans its drawn size: its lower left and upper right corner differ.
+            For Each modul As PVModul In gespeichert.ListePVModule
+                Assert.NotEqual(modul.ListeEckpunkteVonLinksUnten_m(0), modul.ListeEckpunkteVonLinksUnten_m(2))
+            Next
 
             Dim serializer As New XmlSerializer(GetType(Dachzeichnung))
             Dim text As New StringWriter()
