@@ -54,19 +54,28 @@ Partial Public Class UserRoofComplete
     Public Property ColorPen As Color
 
 
-    Public Property ContextMenuStrip_ModuleDrawArea As Object
+    Public Property ContextMenuStrip_ModuleDrawArea As ContextMenuStrip
 
     Public Property Dachausrichtung As Object
 
     Public Property Dachbezeichnung As Object
 
-    Public Property Dacheindeckung As Object
+    ''' <summary>The roof covering of the drawing's data (DatenZeichnung).</summary>
+    Public Property Dacheindeckung As Galnelio.Typ.Dacheindeckung
+        Get
+            If Me.DatenZeichnung Is Nothing Then Return Nothing
+            Return Me.DatenZeichnung.Dacheindeckung
+        End Get
+        Set(ByVal value As Galnelio.Typ.Dacheindeckung)
+            Me.DatenZeichnung.Dacheindeckung = value
+        End Set
+    End Property
 
     Public Property Dachform As Object
 
-    Public Property Dachinformation As Object
+    Public Property Dachinformation As Data.Dachzeichnung
 
-    Public Property DachkonstruktionAnzeigen As Object
+    Public Property DachkonstruktionAnzeigen As Boolean
 
     Public Property DachkonstruktionsTyp As Object
 
@@ -145,7 +154,7 @@ Partial Public Class UserRoofComplete
     Public Property PVAusrichtung As Object
 
 
-    Public Property PfeilAnzeigen As Object
+    Public Property PfeilAnzeigen As Boolean
 
     Public Property Proj_nVerschattetHaufigkeit As Object
 
@@ -262,7 +271,13 @@ Partial Public Class UserRoofComplete
 
     Public Property getDachelemente As Object
 
-    Public Property getDachkonstruktionsart As Object
+    ''' <summary>The roof construction (rafters or purlins) of the drawing's data.</summary>
+    Public ReadOnly Property getDachkonstruktionsart As Galnelio.Typ.Dachkonstruktion
+        Get
+            If Me.DatenZeichnung Is Nothing Then Return Nothing
+            Return Me.DatenZeichnung.DachKonstruktion
+        End Get
+    End Property
 
     Public Property getDachkonstruktion As Object
 
@@ -279,7 +294,13 @@ Partial Public Class UserRoofComplete
 
     Public Property getRoofLayoutCheckSum As Object
 
-    Public Property getTypeDachkonstruktion As Object
+    ''' <summary>The roof construction (rafters or purlins) of the drawing's data.</summary>
+    Public ReadOnly Property getTypeDachkonstruktion As Galnelio.Typ.Dachkonstruktion
+        Get
+            If Me.DatenZeichnung Is Nothing Then Return Nothing
+            Return Me.DatenZeichnung.DachKonstruktion
+        End Get
+    End Property
 
     Public Property getroofarea As Object
 
@@ -307,7 +328,7 @@ Partial Public Class UserRoofComplete
 
     Public Property mounting As Object
 
-    Public Property moveInTilesBool As Object
+    Public Property moveInTilesBool As Boolean
 
     Public Property plainAzimuth As Object
 
@@ -329,7 +350,7 @@ Partial Public Class UserRoofComplete
     Public Sub tasteSenden(ByVal p1 As Object)
     End Sub
 
-    Public Property tempDach As Object
+    Public Property tempDach As Data.Dachzeichnung
 
     Public Property userOffset_upperLeft_IN_PIXEL As PointF
 
@@ -345,11 +366,11 @@ Partial Public Class UserRoofComplete
 
     Public Property Auflager As Object
 
-    Public Property DachpunkteBearbeitbar As Object
+    Public Property DachpunkteBearbeitbar As Boolean
 
-    Public Property DachpunkteVerschiebbar As Object
+    Public Property DachpunkteVerschiebbar As Boolean
 
-    Public Property GestellsystemBearbeitbar As Object
+    Public Property GestellsystemBearbeitbar As Boolean
 
     Public Property Modus As Boolean
 

@@ -40,7 +40,15 @@ Partial Class Dachzeichnung
 
     Public Property Gebaeudehoehe_m As Object
 
+    ''' <summary>The roof construction under the name the reader uses (DachKonstruktion).</summary>
     Public Property Dachkonstruktionsart As Global.Galnelio.Typ.Dachkonstruktion
+        Get
+            Return m_DachKonstruktion
+        End Get
+        Set(ByVal value As Global.Galnelio.Typ.Dachkonstruktion)
+            m_DachKonstruktion = value
+        End Set
+    End Property
 
     ''' <summary>
     ''' Copy through the drawing's own XML, so the copy shares no list or object with the original.
