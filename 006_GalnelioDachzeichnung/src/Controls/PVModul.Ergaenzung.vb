@@ -166,7 +166,12 @@ Partial Class PVModul
 
     Public Property HeightMM As Single
 
-    Public Property TopLeftCorner_mm As Object
+    ''' <summary>The module's upper left corner in mm (its PositionInMM).</summary>
+    Public ReadOnly Property TopLeftCorner_mm As PointF
+        Get
+            Return New PointF(Me.PositionInMM.X, Me.PositionInMM.Y)
+        End Get
+    End Property
 
     Public Function GetModulNahAnMausPosition() As System.Drawing.Point
         Return Nothing
@@ -174,7 +179,12 @@ Partial Class PVModul
 
     Public Property RectAreaInMMx10 As System.Drawing.RectangleF
 
-    Public Property RightBottom As Object
+    ''' <summary>The module's lower right corner in cm (Right_cm, Bottom_cm).</summary>
+    Public ReadOnly Property RightBottom As PointF
+        Get
+            Return New PointF(Me.Right_cm, Me.Bottom_cm)
+        End Get
+    End Property
 
     Public Property index As Integer
 
