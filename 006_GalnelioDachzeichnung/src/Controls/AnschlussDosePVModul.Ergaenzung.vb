@@ -82,7 +82,12 @@ Partial Class AnschlussDosePVModul
         Return Nothing
     End Function
 
-    Public Property DosenGroesse As Object
+    ''' <summary>The box's size (Size).</summary>
+    Public ReadOnly Property DosenGroesse As SizeF
+        Get
+            Return Me.Size
+        End Get
+    End Property
 
     Public Property getNumberAnschlussDose As Object
 

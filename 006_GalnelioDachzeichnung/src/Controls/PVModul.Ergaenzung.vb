@@ -237,9 +237,19 @@ Partial Class PVModul
 
     Public Property ModulTyp As Object
 
-    Public Property getRechteck As Object
+    ''' <summary>The module's frame in mm (Rectangle).</summary>
+    Public ReadOnly Property getRechteck As RectangleF
+        Get
+            Return Me.Rectangle
+        End Get
+    End Property
 
-    Public Property Raumposition_Ursprung As Object
+    ''' <summary>The module's origin (upper left corner) in mm.</summary>
+    Public ReadOnly Property Raumposition_Ursprung As PointF
+        Get
+            Return Me.TopLeftCorner_mm
+        End Get
+    End Property
 
     Public Property Ausrichtung As Integer
 
@@ -261,7 +271,15 @@ Partial Class PVModul
 
     Public Property Y As Integer
 
-    Public Property Modulabstand As Object
+    ''' <summary>The gap to the neighbouring modules in mm.</summary>
+    Public Property Modulabstand As Size
+        Get
+            Return m_Modulabstand_mm
+        End Get
+        Set(ByVal value As Size)
+            m_Modulabstand_mm = value
+        End Set
+    End Property
 
     Public Property Modulausrichtung As Object
 
@@ -353,7 +371,12 @@ Partial Class PVModul
 
     Public Property moved As Boolean
 
-    Public Property Rectangle As Object
+    ''' <summary>The module's frame in mm: its position and size.</summary>
+    Public ReadOnly Property Rectangle As RectangleF
+        Get
+            Return New RectangleF(Me.TopLeftCorner_mm, New SizeF(Me.sizeInMM.Width, Me.sizeInMM.Height))
+        End Get
+    End Property
 
     Public Property Richtung As Global.Galnelio.Typ.Richtung
 
