@@ -61,7 +61,12 @@ Partial Class Dachobjekt
 
     Public Property PosX_cm As Object
 
-    Public Property GetGPointF As Object
+    ''' <summary>The obstacle's position in cm (getPosition_cm).</summary>
+    Public ReadOnly Property GetGPointF As PointF
+        Get
+            Return Me.getPosition_cm()
+        End Get
+    End Property
 
     Public Property PosY_cm As Object
 
