@@ -29,7 +29,13 @@ Partial Public Class RoofElemente
 
     Public Property AnzahlGetauschterModule As Integer
 
-    Public Property AnzahlMakierterModule As Integer
+    ''' <summary>Zahl der markierten (ausgewaehlten) Module.</summary>
+    Public ReadOnly Property AnzahlMakierterModule As Integer
+        Get
+            If m_ListePVModule Is Nothing Then Return 0
+            Return m_ListePVModule.FindAll(Function(modul As Controls.PVModul) modul.Selected).Count
+        End Get
+    End Property
 
     Public Property AnzahlSelektierteAnschlussDosen As Integer
 
@@ -74,7 +80,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property BauelementEbene As Object
+    Private m_BauelementEbene As Bildebene
+
+    ''' <summary>Bildebene BauelementEbene, bei Bedarf angelegt.</summary>
+    Public Property BauelementEbene As Bildebene
+        Get
+            If m_BauelementEbene Is Nothing Then m_BauelementEbene = New Bildebene(Me)
+            Return m_BauelementEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_BauelementEbene = value
+        End Set
+    End Property
 
     Public Property BefestigungsBreite As Single
 
@@ -172,7 +189,18 @@ Partial Public Class RoofElemente
 
     Public Property DachDaten As Object
 
-    Public Property DachEbene As Object
+    Private m_DachEbene As Bildebene
+
+    ''' <summary>Bildebene DachEbene, bei Bedarf angelegt.</summary>
+    Public Property DachEbene As Bildebene
+        Get
+            If m_DachEbene Is Nothing Then m_DachEbene = New Bildebene(Me)
+            Return m_DachEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_DachEbene = value
+        End Set
+    End Property
 
     Public Property DachHoehe_mm As Single
 
@@ -204,11 +232,21 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function DeleteVerschattungPVModul(ByVal p1 As Object) As Object
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' Entfernt die Schatten der Modulreihen mit der ShadyID. Eine ShadyID ohne Index
+    ''' ("id_PVModulRow_5") steht fuer alle Reihen des Feldes ("id_PVModulRow_5_0", "id_PVModulRow_5_1" ...).
+    ''' </summary>
+    Public Sub DeleteVerschattungPVModul(ByVal p_ShadyID As String)
+        If m_arrSchatten Is Nothing Then Exit Sub
+        m_arrSchatten.RemoveAll(Function(schatten As Data.Shadow) schatten.ShadyID = p_ShadyID OrElse (schatten.ShadyID IsNot Nothing AndAlso schatten.ShadyID.StartsWith(p_ShadyID & "_")))
+    End Sub
 
+    ''' <summary>Hebt die Markierung aller Modulfelder auf.</summary>
     Public Sub DeselectAllModulFields(Optional ByVal p1 As Object = Nothing)
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            feld.Markiert = False
+        Next
+        Me.Invalidate()
     End Sub
 
 
@@ -219,13 +257,45 @@ Partial Public Class RoofElemente
     Public Sub DrawnDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>Die Bildebene des Daches (PictureBoxDach).</summary>
     Public Property Ebene_Dach As PictureBox
+        Get
+            Return Me.PictureBoxDach
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxDach = value
+        End Set
+    End Property
 
+    Private m_EbeneModule As Bildebene
+
+    ''' <summary>Die Bildebene der Module, bei Bedarf angelegt.</summary>
     Public Property Ebene_Module As PictureBox
+        Get
+            If m_EbeneModule Is Nothing Then m_EbeneModule = New Bildebene(Me)
+            Return m_EbeneModule
+        End Get
+        Set(ByVal value As PictureBox)
+            m_EbeneModule = TryCast(value, Bildebene)
+        End Set
+    End Property
 
+    ''' <summary>Die Bildebene der Verschattung (PictureBoxSchatten).</summary>
     Public Property Ebene_Verschattung As PictureBox
+        Get
+            Return Me.PictureBoxSchatten
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxSchatten = value
+        End Set
+    End Property
 
-    Public Property EbenenGroesse As PictureBox
+    ''' <summary>Groesse der Bildebenen: die ganze (auch gescrollte) Zeichenflaeche.</summary>
+    Public ReadOnly Property EbenenGroesse As Size
+        Get
+            Return Me.DisplayRectangle.Size
+        End Get
+    End Property
 
 
     Public Property EmpiricalWidth As Single
@@ -283,8 +353,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function GetEbenenRegion(ByVal p1 As Object) As Region
-        Return Nothing
+    ''' <summary>Die Region in Koordinaten der Bildebenen; diese liegen bei (0, 0) der Zeichenflaeche.</summary>
+    Public Function GetEbenenRegion(ByVal p_Region As Region) As Region
+        Return p_Region
     End Function
 
     Public Function GetEinspeisung(ByVal p1 As Object) As Object
@@ -306,8 +377,12 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetPVModulRow(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Die ID des Modulfeldes (und damit seiner Modulreihen), in dem das Modul mit der ID liegt; -1, wenn keines.</summary>
+    Public Function GetPVModulRow(ByVal p_ModulID As Integer) As Integer
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            If feld.arrPVmodule IsNot Nothing AndAlso feld.arrPVmodule.Contains(p_ModulID) Then Return feld.ID
+        Next
+        Return -1
     End Function
 
 
@@ -349,7 +424,15 @@ Partial Public Class RoofElemente
 
     Public Property HintergrundbildZoomProzent As Single
 
+    ''' <summary>Die Bildebene des Hintergrunds (PictureBoxHintergrund).</summary>
     Public Property Hintergrundebene As PictureBox
+        Get
+            Return Me.PictureBoxHintergrund
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.PictureBoxHintergrund = value
+        End Set
+    End Property
 
     Public Property HoeheInMM As Single
 
@@ -382,8 +465,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function IstBlechdach(ByVal p1 As Object) As Boolean
-        Return False
+    ''' <summary>True, wenn die Dachkonstruktion der Zeichnung ein Blechdach ist.</summary>
+    Public Function IstBlechdach(ByVal p_DatenDachzeichnung As Data.Dachzeichnung) As Boolean
+        Return p_DatenDachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH
     End Function
 
 
@@ -420,7 +504,18 @@ Partial Public Class RoofElemente
     Public Property KontaktverbindungRect As RectangleF
 
 
-    Public Property Koordinatenebene As Object
+    Private m_Koordinatenebene As Bildebene
+
+    ''' <summary>Bildebene Koordinatenebene, bei Bedarf angelegt.</summary>
+    Public Property Koordinatenebene As Bildebene
+        Get
+            If m_Koordinatenebene Is Nothing Then m_Koordinatenebene = New Bildebene(Me)
+            Return m_Koordinatenebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Koordinatenebene = value
+        End Set
+    End Property
 
     Public Property Laenge_m_Real As Single
 
@@ -436,9 +531,10 @@ Partial Public Class RoofElemente
     Public Sub MakierteModuleSortieren()
     End Sub
 
-    Public Function MakierungModuleEinzelneAufheben() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Hebt die Markierung aller einzeln markierten Module auf.</summary>
+    Public Sub MakierungModuleEinzelneAufheben()
+        Me.DeselectAllSelectedModule()
+    End Sub
 
     Public Property ManuellesKabel As Object
 
@@ -456,7 +552,18 @@ Partial Public Class RoofElemente
 
     Public Property MassstabY As Object
 
-    Public Property Massstabebene As Object
+    Private m_Massstabebene As Bildebene
+
+    ''' <summary>Bildebene Massstabebene, bei Bedarf angelegt.</summary>
+    Public Property Massstabebene As Bildebene
+        Get
+            If m_Massstabebene Is Nothing Then m_Massstabebene = New Bildebene(Me)
+            Return m_Massstabebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Massstabebene = value
+        End Set
+    End Property
 
     Public Property MausAbsolutPosition As Object
 
@@ -473,6 +580,7 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub ModulFieldAbwählen()
+        Me.DeselectAllModulFields()
     End Sub
 
     Public Property ModulID As Integer
@@ -535,7 +643,11 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Die ModulID ist der Index des Moduls in der Liste: nach dem Entfernen wird neu nummeriert.</summary>
     Public Sub NeuNummerierenModule()
+        For i As Integer = 0 To m_ListePVModule.Count - 1
+            m_ListePVModule(i).ModulID = i
+        Next
     End Sub
 
 
@@ -593,7 +705,18 @@ Partial Public Class RoofElemente
         Return Not Me.HasModulOn(modul_mm)
     End Function
 
-    Public Property PunktEbene As Object
+    Private m_PunktEbene As Bildebene
+
+    ''' <summary>Bildebene PunktEbene, bei Bedarf angelegt.</summary>
+    Public Property PunktEbene As Bildebene
+        Get
+            If m_PunktEbene Is Nothing Then m_PunktEbene = New Bildebene(Me)
+            Return m_PunktEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_PunktEbene = value
+        End Set
+    End Property
 
     Public Property Rahmenbreite_cm As Single
 
@@ -724,7 +847,12 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Markiert alle Modulfelder.</summary>
     Public Sub SelectAllModulFields(Optional ByVal p1 As Object = Nothing)
+        For Each feld As Controls.ModulField In m_ListeModulFelder
+            feld.Markiert = True
+        Next
+        Me.Invalidate()
     End Sub
 
 
@@ -799,7 +927,18 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Property SpurEbene As Object
+    Private m_SpurEbene As Bildebene
+
+    ''' <summary>Bildebene SpurEbene, bei Bedarf angelegt.</summary>
+    Public Property SpurEbene As Bildebene
+        Get
+            If m_SpurEbene Is Nothing Then m_SpurEbene = New Bildebene(Me)
+            Return m_SpurEbene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_SpurEbene = value
+        End Set
+    End Property
 
     Public Property SpurLayer As Object
 
@@ -865,30 +1004,63 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>Kabel als gespiegeltes L: vom Minuspol der ersten Dose waagrecht bis unter/ueber den Pluspol der zweiten, dann senkrecht zu ihm.</summary>
+    Public Sub VerbindungGespiegeltesLErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(plus.X, minus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungLErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>
+    ''' Legt das Kabel mit den Punkten an, nimmt es in die Kabelliste auf und schliesst es an den
+    ''' Minuspol der ersten und den Pluspol der zweiten Dose an, wie die uebrigen Varianten.
+    ''' </summary>
+    Private Sub KabelZwischenDosenAnlegen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_Punkte As List(Of PointF), ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim myKabel As New Controls.Kabel(Me.getNextIDKabel(), p_Punkte, Me, New Decimal(Me.Width / 2.0F + Me.Left),
+                                          New Decimal(Me.Width / 2.0F + Me.Top), New Decimal(m_ScaleFactor / parentRoof.ScaleFactor),
+                                          p_AnlegeArtDesKabels, enumFormDesKabels.Linie)
+        Me.listeKabel.Add(myKabel)
+        Call p_AnschlussDoseModul1.LoetpunktAnschliessen_Minus1(myKabel.guid)
+        Call p_AnschlussDoseModul2.LoetpunktAnschliessen_Plus1(myKabel.guid)
+    End Sub
+
+    ''' <summary>Kabel als L: vom Minuspol der ersten Dose senkrecht auf die Hoehe des Pluspols der zweiten, dann waagrecht zu ihm.</summary>
+    Public Sub VerbindungLErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(minus.X, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
     End Sub
 
-    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    ''' <summary>Dosen in einer Spalte mit Abstand: senkrechte Linie vom Minus- zum Pluspol.</summary>
+    Public Sub VerbindungMitAbstandErzeugenLinie(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicherStrang As Boolean, ByVal p_Abstand As Decimal, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.VerbindungZwischenMinusUndPlusPolAlsSenkrechteLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
     End Sub
 
 
-    Public Sub VerbindungQuerErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>Kabel quer: auf gerader Linie vom Minuspol der ersten zum Pluspol der zweiten Dose.</summary>
+    Public Sub VerbindungQuerErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {p_AnschlussDoseModul1.Loetpunkt_Minus1, p_AnschlussDoseModul2.Loetpunkt_Plus1}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
     End Sub
 
 
-    Public Sub VerbindungZurMitteErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
+    ''' <summary>
+    ''' Kabel zur Mitte: vom Minuspol der ersten Dose waagrecht bis zur Mitte zwischen beiden Polen,
+    ''' dort senkrecht auf die Hoehe des Pluspols und waagrecht zu ihm.
+    ''' </summary>
+    Public Sub VerbindungZurMitteErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Dim mitteX As Single = (minus.X + plus.X) / 2.0F
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(mitteX, minus.Y), New PointF(mitteX, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
     Public Property VerblechungOffsetLinks As Single
@@ -909,7 +1081,18 @@ Partial Public Class RoofElemente
 
     Public Property ZeichenLayer As Object
 
-    Public Property Zeichenebene As Object
+    Private m_Zeichenebene As Bildebene
+
+    ''' <summary>Bildebene Zeichenebene, bei Bedarf angelegt.</summary>
+    Public Property Zeichenebene As Bildebene
+        Get
+            If m_Zeichenebene Is Nothing Then m_Zeichenebene = New Bildebene(Me)
+            Return m_Zeichenebene
+        End Get
+        Set(ByVal value As Bildebene)
+            m_Zeichenebene = value
+        End Set
+    End Property
 
     Public Property Zeichenflaeche As Object
 
@@ -985,7 +1168,12 @@ Partial Public Class RoofElemente
 
     Public Property anzahlModuleInReihe As Integer
 
-    Public Property anzahlSelektierteModule As Integer
+    ''' <summary>Zahl der ausgewaehlten Module.</summary>
+    Public ReadOnly Property anzahlSelektierteModule As Integer
+        Get
+            Return Me.AnzahlMakierterModule
+        End Get
+    End Property
 
 
     Public Sub berechneZusammengefassteModulfelder()
@@ -1040,13 +1228,17 @@ Partial Public Class RoofElemente
 
     Public Property decAnschlussDoseAbstandDurchmesser As Single
 
+    ''' <summary>Entfernt alle Modulfelder mit ihren Modulen.</summary>
     Public Sub deleteAllModulFields()
+        Me.DeleteAllModule()
     End Sub
 
 
 
 
+    ''' <summary>Entfernt die ausgewaehlten Module.</summary>
     Public Sub deleteSelectetModulField()
+        Me.DeleteAllSelectedModule()
     End Sub
 
 
@@ -2871,5 +3063,72 @@ Partial Public Class RoofElemente
         UpdatePVModulZusammengehoerigeListe()
         res_InstanceCreateModulliste(RectangleF.Empty)
     End Sub
+
+    ''' <summary>
+    ''' Eine Bildebene der Zeichnung: ein Bild in der Groesse der Zeichenflaeche, auf das ueber
+    ''' Graphics gezeichnet wird, mit Hintergrundfarbe und einem Bereich, auf den beschnitten wird.
+    ''' </summary>
+    Public Class Bildebene
+        Inherits PictureBox
+
+        Private m_Graphics As Graphics
+        Private m_Bereich As Region
+
+        Public Property Hintergrundfarbe As Color = Color.Transparent
+
+        Public Sub New(ByVal p_Zeichenflaeche As Control)
+            Me.Location = New Point(0, 0)
+            Me.Size = If(p_Zeichenflaeche Is Nothing, New Size(1, 1), p_Zeichenflaeche.ClientSize)
+            Me.BackColor = Color.Transparent
+        End Sub
+
+        Public Property Groesse As Size
+            Get
+                Return Me.Size
+            End Get
+            Set(ByVal value As Size)
+                If value <> Me.Size Then
+                    Me.Size = value
+                    Me.NeuesBild()
+                End If
+            End Set
+        End Property
+
+        Public Property Bereich As Region
+            Get
+                Return m_Bereich
+            End Get
+            Set(ByVal value As Region)
+                m_Bereich = value
+                If m_Graphics IsNot Nothing AndAlso value IsNot Nothing Then m_Graphics.Clip = value
+            End Set
+        End Property
+
+        ''' <summary>Grafik des Bildes der Ebene; das Bild wird bei Bedarf in der Groesse der Ebene angelegt.</summary>
+        Public Shadows ReadOnly Property Graphics As Graphics
+            Get
+                If m_Graphics Is Nothing Then Me.NeuesBild()
+                Return m_Graphics
+            End Get
+        End Property
+
+        Private Sub NeuesBild()
+            If m_Graphics IsNot Nothing Then m_Graphics.Dispose()
+            Dim altesBild As Image = Me.Image
+            Me.Image = New Bitmap(System.Math.Max(1, Me.Width), System.Math.Max(1, Me.Height))
+            If altesBild IsNot Nothing Then altesBild.Dispose()
+            m_Graphics = System.Drawing.Graphics.FromImage(Me.Image)
+            If m_Bereich IsNot Nothing Then m_Graphics.Clip = m_Bereich
+            m_Graphics.Clear(Me.Hintergrundfarbe)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso m_Graphics IsNot Nothing Then
+                m_Graphics.Dispose()
+                m_Graphics = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
 
 End Class
