@@ -102,7 +102,15 @@ Partial Class PVModul
 
     Public Property Moduldaten As Object
 
+    ''' <summary>The module's drawn size, kept as its Size_cm (as Width and Height do).</summary>
     Public Property Size As System.Drawing.Size
+        Get
+            Return New Size(MyBase.Width, MyBase.Height)
+        End Get
+        Set(ByVal value As System.Drawing.Size)
+            Me.Size_cm = New SizeF(value.Width, value.Height)
+        End Set
+    End Property
 
     Public Property WechselrichterSetzen As Object
 
@@ -158,7 +166,12 @@ Partial Class PVModul
 
     Public Property HeightMM As Single
 
-    Public Property TopLeftCorner_mm As Object
+    ''' <summary>The module's upper left corner in mm (its PositionInMM).</summary>
+    Public ReadOnly Property TopLeftCorner_mm As PointF
+        Get
+            Return New PointF(Me.PositionInMM.X, Me.PositionInMM.Y)
+        End Get
+    End Property
 
     Public Function GetModulNahAnMausPosition() As System.Drawing.Point
         Return Nothing
@@ -166,7 +179,12 @@ Partial Class PVModul
 
     Public Property RectAreaInMMx10 As System.Drawing.RectangleF
 
-    Public Property RightBottom As Object
+    ''' <summary>The module's lower right corner in cm (Right_cm, Bottom_cm).</summary>
+    Public ReadOnly Property RightBottom As PointF
+        Get
+            Return New PointF(Me.Right_cm, Me.Bottom_cm)
+        End Get
+    End Property
 
     Public Property index As Integer
 
@@ -219,9 +237,19 @@ Partial Class PVModul
 
     Public Property ModulTyp As Object
 
-    Public Property getRechteck As Object
+    ''' <summary>The module's frame in mm (Rectangle).</summary>
+    Public ReadOnly Property getRechteck As RectangleF
+        Get
+            Return Me.Rectangle
+        End Get
+    End Property
 
-    Public Property Raumposition_Ursprung As Object
+    ''' <summary>The module's origin (upper left corner) in mm.</summary>
+    Public ReadOnly Property Raumposition_Ursprung As PointF
+        Get
+            Return Me.TopLeftCorner_mm
+        End Get
+    End Property
 
     Public Property Ausrichtung As Integer
 
@@ -243,7 +271,15 @@ Partial Class PVModul
 
     Public Property Y As Integer
 
-    Public Property Modulabstand As Object
+    ''' <summary>The gap to the neighbouring modules in mm.</summary>
+    Public Property Modulabstand As Size
+        Get
+            Return m_Modulabstand_mm
+        End Get
+        Set(ByVal value As Size)
+            m_Modulabstand_mm = value
+        End Set
+    End Property
 
     Public Property Modulausrichtung As Object
 
@@ -293,8 +329,9 @@ Partial Class PVModul
     Public Sub setRasterWerte(ByVal p1 As Object)
     End Sub
 
-    Public Function getPosiAufLeinwand() As Object
-        Return Nothing
+    ''' <summary>The module's upper left corner on the drawing in mm (its PositionInMM).</summary>
+    Public Function getPosiAufLeinwand() As PointF
+        Return New PointF(Me.PositionInMM.X, Me.PositionInMM.Y)
     End Function
 
     Public Property FortlaufendeNummer As Integer
@@ -334,7 +371,12 @@ Partial Class PVModul
 
     Public Property moved As Boolean
 
-    Public Property Rectangle As Object
+    ''' <summary>The module's frame in mm: its position and size.</summary>
+    Public ReadOnly Property Rectangle As RectangleF
+        Get
+            Return New RectangleF(Me.TopLeftCorner_mm, New SizeF(Me.sizeInMM.Width, Me.sizeInMM.Height))
+        End Get
+    End Property
 
     Public Property Richtung As Global.Galnelio.Typ.Richtung
 
