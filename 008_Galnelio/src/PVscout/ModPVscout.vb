@@ -41,8 +41,8 @@ Partial Public Module ModPVscout
         Dim dAusrichtung As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
 
         For Each dAusrichtung In CType(p_AbschaetzungDachFlaecheErgebnis, AbschaetzungDachFlaecheErgebnis).ModulVerteilung
-            ' Sums Anzahl × Leistung / 1000, for example 20 × 400 = 8.0.
-            dcAnzahlModule += CType(dAusrichtung.Anzahl * dAusrichtung.Module.Leistung / 1000, Double)
+            ' Sums AnzahlModule × Leistung / 1000, for example 20 × 400 = 8.0.
+            dcAnzahlModule += CType(dAusrichtung.AnzahlModule * dAusrichtung.IPVModul.Leistung / 1000, Double)
         Next
         ' Math.Round rounds to even, so 8.5 becomes 8 and 8.51 becomes 9.
         dcAnzahlModule = Math.Round(dcAnzahlModule)
