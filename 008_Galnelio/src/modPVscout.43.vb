@@ -47,10 +47,10 @@ Partial Module ModPVscout
     ''' Returns the module estimate for the representative storage systems, or for one storage-free
     ''' placeholder when p_MitPVSpeicher is False.
     ''' </summary>
-    Private Function getAbgeschaetzteAnzahlModule(ByVal p_MitPVSpeicher As Boolean) As Kombination.AbschaetzungDachFlaecheErgebnis
+    Private Function getAbgeschaetzteAnzahlModule(ByVal p_MitPVSpeicher As Boolean) As Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis
 
         Dim l_simulationssystemListe As List(Of Galnelio.Interface.Elektrik.IPvSpeicher)
-        Dim l_abschaetzung As Kombination.AbschaetzungDachFlaeche
+        Dim l_abschaetzung As Galnelio.Auslegung.Kombination.AbschaetzungDachFlaeche
         Dim l_dachinfolist As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
         Dim lp_lastprofil_Data As Lastprofil_Data
         Dim l_strompreis, l_verguetung As Double
@@ -193,15 +193,15 @@ Partial Module ModPVscout
 
         ' Each failed precondition returns an empty result object, never Nothing.
         If l_simulationssystemListe Is Nothing OrElse l_simulationssystemListe.Count = 0 Then
-            Return New Kombination.AbschaetzungDachFlaecheErgebnis()
+            Return New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis()
         End If
 
         If lp_lastprofil_Data Is Nothing Then
-            Return New Kombination.AbschaetzungDachFlaecheErgebnis()
+            Return New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis()
         End If
 
         If l_dachinfolist Is Nothing OrElse l_dachinfolist.Count = 0 Then
-            Return New Kombination.AbschaetzungDachFlaecheErgebnis()
+            Return New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis()
         End If
 
         'Klimatabelle holen
@@ -212,7 +212,7 @@ Partial Module ModPVscout
         l_sysMitPvSpeicher = False
 
         'Erzeugen der abgeschätzten Anzahl der Module für die Indikation
-        l_abschaetzung = New Kombination.AbschaetzungDachFlaeche(CType(l_simulationssystemListe, List(Of Galnelio.Interface.Elektrik.IPvSpeicher)), l_dachinfolist, lp_lastprofil_Data, l_klimatabelleTC.Item1, l_klimatabelleTC.Item2, 60, l_verguetung, l_strompreis, True, l_faktor, l_sysMitPvSpeicher)
+        l_abschaetzung = New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaeche(CType(l_simulationssystemListe, List(Of Galnelio.Interface.Elektrik.IPvSpeicher)), l_dachinfolist, lp_lastprofil_Data, l_klimatabelleTC.Item1, l_klimatabelleTC.Item2, 60, l_verguetung, l_strompreis, True, l_faktor, l_sysMitPvSpeicher)
 
         ' Exceptions from the calculation are swallowed, so the result checks below decide what is
         ' returned.
@@ -222,14 +222,14 @@ Partial Module ModPVscout
         End Try
 
         If l_abschaetzung Is Nothing Then
-            Return New Kombination.AbschaetzungDachFlaecheErgebnis()
+            Return New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis()
         End If
 
         If l_abschaetzung.getErgebnis() Is Nothing Then
-            Return New Kombination.AbschaetzungDachFlaecheErgebnis()
+            Return New Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis()
         End If
 
-        Return CType(l_abschaetzung.getErgebnis(), Kombination.AbschaetzungDachFlaecheErgebnis)
+        Return CType(l_abschaetzung.getErgebnis(), Galnelio.Auslegung.Kombination.AbschaetzungDachFlaecheErgebnis)
 
     End Function
 
