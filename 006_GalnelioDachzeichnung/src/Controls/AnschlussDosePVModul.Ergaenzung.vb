@@ -253,24 +253,6 @@ Partial Class AnschlussDosePVModul
     End Property
 
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
-    Public Property Selektiert As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     Public Sub SetzeStatusSelected(ByVal p_Selected As Boolean)
         Me.Selected = p_Selected
     End Sub

@@ -134,15 +134,6 @@ Partial Class Dachkonstruktion
 
     ' Values under the names the drawing uses; they are the item's own.
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     Public ReadOnly Property GetSizeFinDrawing As SizeF
         Get
             Return Me.Size_cm

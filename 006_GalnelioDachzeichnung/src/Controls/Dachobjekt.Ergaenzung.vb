@@ -165,24 +165,6 @@ Partial Class Dachobjekt
 
     ' Selection under the names the drawing uses (Selected).
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
-    Public Property Selektiert As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     Public Property setSelected As Boolean
         Get
             Return Me.Selected

@@ -53,24 +53,6 @@ Partial Class Kabel
 
     ' Selection under the names the drawing uses (Selected).
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
-    Public Property Selektiert As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     Public Property IstKabelSelektiert As Boolean
         Get
             Return Me.Selected

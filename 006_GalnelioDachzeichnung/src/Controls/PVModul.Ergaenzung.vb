@@ -402,24 +402,6 @@ Partial Class PVModul
 
     ' Selection under the names the drawing uses; all are the item's Selected.
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
-    Public Property Selektiert As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     Public Property ModulIsSelected As Boolean
         Get
             Return Me.Selected

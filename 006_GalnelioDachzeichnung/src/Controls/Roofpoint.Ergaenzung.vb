@@ -31,15 +31,6 @@ Partial Class Roofpoint
     End Sub
 
 
-    Public Property IsSelected As Boolean
-        Get
-            Return Me.Selected
-        End Get
-        Set(ByVal value As Boolean)
-            Me.Selected = value
-        End Set
-    End Property
-
     ' Values under the names the drawing uses; they are the item's own.
 
     Public Property RoofPointId As Integer
