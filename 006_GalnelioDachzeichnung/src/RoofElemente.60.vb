@@ -209,7 +209,7 @@ Partial Public Class RoofElemente
             breiteInCm = m_RoofRight_mm - m_RoofLeft_mm
             hoeheInCm = m_RoofBottom_mm - m_RoofTop_mm
 
-            Select Case parentRoof.Dachform
+            Select Case parentRoof.Dachart
 
                 Case Dachart.FLACHDACH, Dachart.FASSADE
                     ZEF2D = New Statik.ZoneEinteilungFlachdach(breiteInCm, hoeheInCm, parentRoof.ScaleFactor, parentRoof.Auflager)

@@ -7,8 +7,8 @@ Partial Public Class RoofElemente
 
 
     ''' <summary>
-    ''' Paints the gable roof zones: edges with the getroofarea brush, corners with the mounting
-    ''' brush. Later fills paint over earlier ones where zones overlap. The reg and reg1
+    ''' Paints the gable roof zones: edges with the getBrushRandbereich brush, corners with the
+    ''' getBrushEckbereich brush. Later fills paint over earlier ones where zones overlap. The reg and reg1
     ''' arguments are reassigned for every zone, so the caller's Regions are left unchanged.
     ''' </summary>
     Private Sub drawEinteilungCalnoviaSatteldach(ByVal reg As Region, ByVal reg1 As Region, ByRef p_Graphic As System.Drawing.Graphics, Optional ByVal p_OffsetX As Single = 0, Optional ByVal p_OffsetY As Single = 0)
@@ -23,7 +23,7 @@ Partial Public Class RoofElemente
         lnght = m_RoofBottom_mm - m_RoofTop_mm
         ' The zone sizes (DoubleHalfWidth, DoubleWaste, GiebelBreite, WalmTH) all come from
         ' these four inputs. Every zone below depends on them.
-        se1 = New ZoneEinteilung(lngt, lnght, parentRoof.SumWidth_mm, parentRoof.SumWaste_mm)
+        se1 = New ZoneEinteilung(lngt, lnght, parentRoof.Gebaeudehoehe, parentRoof.Dachneigung)
 
         ' Randbereich unten zwischen den Ecken
         po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + se1.DoubleHalfWidth * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
@@ -36,14 +36,14 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        ' Clip area is the Fusspunkt rectangle, placed at the negative offset so it shares the
+        ' Clip area is the roof frame's rectangle, placed at the negative offset so it shares the
         ' zone's offset-free coordinates.
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         ' Intersect before Translate. Reversing the order would clip against a shifted area.
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushRandbereich, reg1)
 
         ' Eckbereich unten links
         po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
@@ -53,11 +53,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.mounting, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushEckbereich, reg1)
 
         ' Eckbereich unten rechts
         po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleHalfWidth * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.DoubleWaste * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
@@ -68,11 +68,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.mounting, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushEckbereich, reg1)
 
         ' Randbereich links
         po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofTop_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetYTemp_cm)
@@ -84,11 +84,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushRandbereich, reg1)
 
         ' Eckbereich links unten
         po = New Point(m_RoofLeft_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
@@ -98,11 +98,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.mounting, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushEckbereich, reg1)
 
         ' Randbereich rechts
         po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofTop_mm * Me.ScaleFactor / 10 + panelOffset / 2 + m_OffsetYTemp_cm)
@@ -112,11 +112,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.getroofarea, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushRandbereich, reg1)
 
         ' Eckbereich rechts unten
         po = New Point(m_RoofRight_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.GiebelBreite * Me.ScaleFactor / 10 + m_OffsetXTemp_cm, m_RoofBottom_mm * Me.ScaleFactor / 10 + panelOffset / 2 - se1.WalmTH * Me.ScaleFactor / 10 + m_OffsetYTemp_cm)
@@ -126,11 +126,11 @@ Partial Public Class RoofElemente
         reg = New Region(rect)
         po = New Point(-p_OffsetX, -p_OffsetY)
         poa = po
-        rect1 = New Rectangle(poa, parentRoof.Fusspunkt.Rechteck.Size)
+        rect1 = New Rectangle(poa, parentRoof.RoofFrame.Bounds.Size)
         reg1 = New Region(rect1)
         reg1.Intersect(reg)
         reg1.Translate(p_OffsetX, p_OffsetY)
-        p_Graphic.FillRegion(parentRoof.mounting, reg1)
+        p_Graphic.FillRegion(parentRoof.getBrushEckbereich, reg1)
 
     End Sub
 

@@ -2897,6 +2897,8 @@ Partial Public Class RoofElemente
                 punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm))
                 Me.AddRoofPoint(punkt)
             Next
+            ' Die Dachabmessung (m_RoofLeft_mm ...) folgt den neuen Punkten.
+            Me.UpdateRoofAbmessung()
         End If
         For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
             punkt.Visible = p_Sichtbar

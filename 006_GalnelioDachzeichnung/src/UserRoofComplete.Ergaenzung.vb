@@ -71,15 +71,18 @@ Partial Public Class UserRoofComplete
         End Set
     End Property
 
-    Public Property Dachform As Object
-
     Public Property Dachinformation As Data.Dachzeichnung
 
     Public Property DachkonstruktionAnzeigen As Boolean
 
     Public Property DachkonstruktionsTyp As Object
 
-    Public Property Dachneigung As Single
+    ''' <summary>Die Dachneigung (Grad) aus den Daten der Zeichnung.</summary>
+    Public ReadOnly Property Dachneigung As Single
+        Get
+            Return Me.DatenZeichnung.DachNeigung_grad
+        End Get
+    End Property
 
     Public Sub Dachsicht_CalculateValues()
     End Sub
@@ -89,9 +92,12 @@ Partial Public Class UserRoofComplete
     Public Property Drehwinkel As Single
 
 
-    Public Property Fusspunkt As Object
-
-    Public Property Gebaeudehoehe As Single
+    ''' <summary>Die Gebaeudehoehe (mm) aus den Daten der Zeichnung.</summary>
+    Public ReadOnly Property Gebaeudehoehe As Single
+        Get
+            Return Me.DatenZeichnung.Gebaeudehoehe
+        End Get
+    End Property
 
     Public Property GeneratorMontageGestell As Object
 
@@ -205,10 +211,6 @@ Partial Public Class UserRoofComplete
     Public Property StiftDicke As Object
 
 
-    Public Property SumWaste_mm As Single
-
-    Public Property SumWidth_mm As Single
-
 
 
     Public Property Verschattung As Object
@@ -256,7 +258,12 @@ Partial Public Class UserRoofComplete
         Return Nothing
     End Function
 
-    Public Property getBrushEckbereich As Brush
+    ''' <summary>Pinsel der Eckbereiche der Windlastzonen (Farbeinstellung BelastungszoneEcke).</summary>
+    Public ReadOnly Property getBrushEckbereich As Brush
+        Get
+            Return New SolidBrush(If(Me.farbEinstellung, New Farbeinstellungen()).BelastungszoneEcke)
+        End Get
+    End Property
 
 
 
@@ -265,7 +272,12 @@ Partial Public Class UserRoofComplete
         Return Me.getBrushRafterPoint(CBool(p_Active), False)
     End Function
 
-    Public Property getBrushRandbereich As Brush
+    ''' <summary>Pinsel der Randbereiche der Windlastzonen (Farbeinstellung BelastungszoneLaengs).</summary>
+    Public ReadOnly Property getBrushRandbereich As Brush
+        Get
+            Return New SolidBrush(If(Me.farbEinstellung, New Farbeinstellungen()).BelastungszoneLaengs)
+        End Get
+    End Property
 
 
 
@@ -302,8 +314,6 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
-    Public Property getroofarea As Object
-
     Public Property hasPfettendach As Boolean
 
     Public Property hatDkSeitenansicht As Boolean
@@ -325,8 +335,6 @@ Partial Public Class UserRoofComplete
     Public Property kabelModus As Boolean
 
     Public Property kwpDcMaxNeu As Object
-
-    Public Property mounting As Object
 
     Public Property moveInTilesBool As Boolean
 

@@ -51,4 +51,44 @@ Public Class ZoneEinteilungTest
         Assert.True(zonen.IstInRandbereich(0, 10000, 0, 6000, New PointF(5000, 500)))
         Assert.False(New ZoneEinteilung(10000, 6000, 8000, 0).IstInRandbereich(0, 10000, 0, 6000, New PointF(5000, 500)))
     End Sub
+
+    ' The drawing paints the zones of a gable roof 10 m x 6 m, 8 m above ground, 30° pitch, in
+    ' the load-zone colours of its colour settings: the edge strips (BelastungszoneLaengs) and
+    ' the corners (BelastungszoneEcke, here set apart as red) both appear on the picture.
+    <Fact>
+    Public Sub Satteldach_ZonenGezeichnet()
+        Using fenster As New Windows.Forms.Form(), dach As New Galnelio.Dachzeichnung.UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As New Galnelio.Dachzeichnung.Data.Dachzeichnung()
+            daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(10000, 0)),
+                New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(10000, 6000)),
+                New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 6000))}
+            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            daten.Gebaeudehoehe = 8000
+            daten.DachNeigung_grad = 30
+            dach.DatenZeichnung = daten
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim farben As New Galnelio.Dachzeichnung.Farbeinstellungen()
+            farben.BelastungszoneEcke = Color.Red
+            dach.farbEinstellung = farben
+
+            Dim groesse As Size = dach.RoofFrame.Bounds.Size
+            Using bild As New Bitmap(groesse.Width, groesse.Height), grafik As Graphics = Graphics.FromImage(bild)
+                grafik.Clear(Color.White)
+                dach.RoofElemente1.DrawEinteilungCalnovia(grafik)
+                Dim rand As Integer = 0, ecke As Integer = 0
+                For x As Integer = 0 To bild.Width - 1
+                    For y As Integer = 0 To bild.Height - 1
+                        Dim farbe As Color = bild.GetPixel(x, y)
+                        If farbe.ToArgb() = Color.Red.ToArgb() Then ecke += 1
+                        If farbe.ToArgb() = farben.BelastungszoneLaengs.ToArgb() Then rand += 1
+                    Next
+                Next
+                Assert.True(rand > 0)
+                Assert.True(ecke > 0)
+            End Using
+        End Using
+    End Sub
 End Class
