@@ -148,10 +148,34 @@ Partial Public Class RoofElemente
     Public Sub BuildContextMenuHindernis(ByVal p1 As Object)
     End Sub
 
-    Public Sub BuildContextMenuMarkerL(ByVal p1 As Object)
+    ''' <summary>
+    ''' Modulraster-Menue: Startpunkt markieren, Raster aktivieren und deaktivieren. Die beiden
+    ''' Rastereintraege heissen so, wie ModulRaster sie ueber SetMenuItemVisible umschaltet
+    ''' (MENU_ITEM_3036 aktivieren, MENU_ITEM_3180 deaktivieren; anfangs ist kein Raster aktiv).
+    ''' </summary>
+    Public Sub BuildContextMenuMarkerL(ByVal p_ContextMenu As ContextMenu)
+        modulRasterItem = NeuerEintrag("modulRasterItem")
+        addModulRasterItem = NeuerEintrag("addModulRasterItem")
+        rasterAktivierenRoofElementItem = NeuerEintrag("MENU_ITEM_3036")
+        rasterDeaktivierenRoofElementItem = NeuerEintrag("MENU_ITEM_3180")
+        rasterDeaktivierenRoofElementItem.Visible = False
+        AddHandler addModulRasterItem.Click, AddressOf Me.addModulInRasterItem_Click
+        AddHandler rasterAktivierenRoofElementItem.Click, AddressOf Me.rasterAktivierenItem_Click
+        AddHandler rasterDeaktivierenRoofElementItem.Click, AddressOf Me.rasterDeaktivierenItem_Click
+        modulRasterItem.MenuItems.Add(addModulRasterItem)
+        modulRasterItem.MenuItems.Add(rasterAktivierenRoofElementItem)
+        modulRasterItem.MenuItems.Add(rasterDeaktivierenRoofElementItem)
+        p_ContextMenu.MenuItems.Add(modulRasterItem)
     End Sub
 
-    Public Sub BuildContextMenuNeigung(ByVal p1 As Object)
+    ''' <summary>Eintraege, die die Anzeige der Dachausrichtung (First und Sueden) ein- und ausschalten.</summary>
+    Public Sub BuildContextMenuNeigung(ByVal p_ContextMenu As ContextMenu)
+        ausrichtungAnzeigen = NeuerEintrag("ausrichtungAnzeigen")
+        ausrichtungAusblenden = NeuerEintrag("ausrichtungAusblenden")
+        AddHandler ausrichtungAnzeigen.Click, Sub(sender As Object, e As EventArgs) parentRoof.AusrichtungAnzeigen(True)
+        AddHandler ausrichtungAusblenden.Click, Sub(sender As Object, e As EventArgs) parentRoof.AusrichtungAnzeigen(False)
+        p_ContextMenu.MenuItems.Add(ausrichtungAnzeigen)
+        p_ContextMenu.MenuItems.Add(ausrichtungAusblenden)
     End Sub
 
 
@@ -159,7 +183,14 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub BuildContextMenuVereinfacht(ByVal p1 As Object)
+    ''' <summary>Vereinfachte Belegung: das Dach mit einem Klick hochkant oder quer voll belegen.</summary>
+    Public Sub BuildContextMenuVereinfacht(ByVal p_ContextMenu As ContextMenu)
+        Dim vollHochkant As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddModulVollItem")
+        Dim vollQuer As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddModulQuerformatVollItem")
+        AddHandler vollHochkant.Click, AddressOf Me.AddModulVollItem_Click
+        AddHandler vollQuer.Click, AddressOf Me.AddModulQuerformatVollItem_Click
+        p_ContextMenu.MenuItems.Add(vollHochkant)
+        p_ContextMenu.MenuItems.Add(vollQuer)
     End Sub
 
     Public Sub ButtonDACHLoeschen(ByVal p1 As Object)
@@ -1753,7 +1784,12 @@ Partial Public Class RoofElemente
 
     Public Property BackgroundImageVirtuellPVModul As Object
 
-    Public Property BackgroundPicture As PictureBox
+    ''' <summary>Die Hintergrundebene (PictureBoxHintergrund).</summary>
+    Public ReadOnly Property BackgroundPicture As PictureBox
+        Get
+            Return Me.PictureBoxHintergrund
+        End Get
+    End Property
 
     Public Property DistanceFromGround As Object
 
@@ -1785,7 +1821,12 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Property HooksPicture As PictureBox
+    ''' <summary>Die mittlere Ebene zwischen Hintergrund und Dach (PictureBoxSchatten).</summary>
+    Public ReadOnly Property HooksPicture As PictureBox
+        Get
+            Return Me.PictureBoxSchatten
+        End Get
+    End Property
 
     Public Property IsDrawing As Boolean
 
@@ -1797,7 +1838,12 @@ Partial Public Class RoofElemente
 
     Public Property ModuleSlope_math As Object
 
-    Public Property ModulsPicture As PictureBox
+    ''' <summary>Die Ebene des Daches mit den Modulen (PictureBoxDach).</summary>
+    Public ReadOnly Property ModulsPicture As PictureBox
+        Get
+            Return Me.PictureBoxDach
+        End Get
+    End Property
 
     Public Property Modul As Object
 
@@ -1812,9 +1858,12 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Property RoofSize As Single
-
-    Public Property RoofdisplayModus As Boolean
+    ''' <summary>Groesse eines Dachpunktes (cm); die Zeichnung beginnt um ihre Haelfte versetzt.</summary>
+    Public ReadOnly Property RoofSize As Single
+        Get
+            Return Me.RoofpointSize_cm
+        End Get
+    End Property
 
     Public Property RotationAngleModul As Object
 

@@ -108,7 +108,7 @@ Partial Public Class UserRoofComplete
 			regionFill = New System.Drawing.Region(cliprect)
 			regionFill.Intersect(regionElement)
 			regionFill.Translate(RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
-			graph.FillRegion(RoofBrush, regionFill)
+			graph.FillRegion(getBrushRoof(), regionFill)
 		Catch ex As Exception
 		End Try
 
@@ -150,7 +150,7 @@ Partial Public Class UserRoofComplete
 		End If
 
 		Try
-			If RoofElemente1.RoofdisplayModus = enumDachModus.GestellsystemEbene Then
+			If RoofElemente1.DachModus = enumDachModus.GestellsystemEbene Then
 				CType(RoofElemente1, RoofElemente).DrawDachPunkte(graph, RoofFrame.AutoScrollPosition.X, RoofFrame.AutoScrollPosition.Y)
 			End If
 		Catch ex As Exception

@@ -46,8 +46,12 @@ Partial Public Class UserRoofComplete
 
 
 
-    Public Function CalculateBucketSize(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
+    ''' <summary>
+    ''' Groesse des Hintergrundbildes beim weiten Rollen: das kleinste Vielfache der sichtbaren
+    ''' Groesse, das den Wert aufnimmt (Wert 650 bei 200 sichtbar ergibt 800).
+    ''' </summary>
+    Public Function CalculateBucketSize(ByVal p_Wert As Integer, ByVal p_Sichtbar As Integer) As Integer
+        Return CInt(Math.Ceiling(p_Wert / p_Sichtbar)) * p_Sichtbar
     End Function
 
 
@@ -72,6 +76,11 @@ Partial Public Class UserRoofComplete
     End Property
 
     Public Property Dachinformation As Data.Dachzeichnung
+
+    ''' <summary>Meldet dem Programm, ob die Ausrichtung des Daches angezeigt werden soll.</summary>
+    Public Sub AusrichtungAnzeigen(ByVal p_Anzeigen As Boolean)
+        RaiseEvent roofAusrichtungAnzeigen(Me, EventArgs.Empty, p_Anzeigen)
+    End Sub
 
     Public Property DachkonstruktionAnzeigen As Boolean
 
@@ -178,8 +187,6 @@ Partial Public Class UserRoofComplete
 
 
     Public Property RoofAngle As Object
-
-    Public Property RoofBrush As Brush
 
     Public Property ScaleFaktorUnterdachAussparung As Single
 
