@@ -5,7 +5,6 @@ Imports Galnelio.Controls
 
 Partial Public Module ModPVscout
 
-    Public Const c_AnzahlDatenbanken As Int32 = 13
 
 #Region "Stückliste"
 

@@ -15,9 +15,7 @@ Imports Galnelio.Helper.XML
 
 Partial Public Module ModPVscout
 
-   Friend g_projekt As Projekt
 
-   Public Const c_AnzahlDatenbanken As Integer = 13
 
 #Region " Variablen "
    Private navigationsItemListe As Hashtable

@@ -9,10 +9,8 @@ Partial Module ModPVscout
 #Region "Statisch"
 #Region "Members"
 
-    Public Const c_AnzahlDatenbanken As Integer = 13
 
 #If CONFIG <> "Portal" Then
-    Friend g_projekt As Galnelio.Auslegung.Projekt
 #End If
 
 #End Region

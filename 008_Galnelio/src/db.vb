@@ -27,7 +27,7 @@ Public Module db
     ''' Liest die Produktdatenbanken aus ihren Dateien neu ein.
     ''' </summary>
     Public Sub initializeDbFromXML()
-        reloadDatenbanken()
+        ModPVscout.reloadDatenbanken()
     End Sub
 
 End Module

@@ -699,11 +699,11 @@ Public Class Settings
         End Set
     End Property
 
-    Public Property DefaultWR As Wechselrichter
+    Public Property DefaultWR As Galnelio.Artikel.Wechselrichter
         Get
-            Return CType(GetValue(SettingsParameter.DefaultNachverschaltungsWR), Wechselrichter)
+            Return CType(GetValue(SettingsParameter.DefaultNachverschaltungsWR), Galnelio.Artikel.Wechselrichter)
         End Get
-        Set(value As Wechselrichter)
+        Set(value As Galnelio.Artikel.Wechselrichter)
             SetValue(SettingsParameter.DefaultNachverschaltungsWR, value)
         End Set
     End Property
@@ -991,9 +991,9 @@ Public Class Settings
             Case SettingsParameter.Wartungsgang
                 Return GetType(Galnelio.Dachzeichnung.Data.Wartungsgang)
             Case SettingsParameter.DefaultPVM
-                Return GetType(PVModul)
+                Return GetType(Galnelio.Artikel.PVModul)
             Case SettingsParameter.DefaultNachverschaltungsWR
-                Return GetType(Wechselrichter)
+                Return GetType(Galnelio.Artikel.Wechselrichter)
             Case SettingsParameter.VerschattungSonnenstandsalgorithmus
                 Return GetType(Galnelio.Verschattung.Sonnenstandsalgorithmus.Sonnenstandsalgorithmus)
             Case SettingsParameter.KundenArtikelnummern

@@ -404,7 +404,7 @@ Public Class FrmSplash
 
     Public Overrides Function DatenbankenEinlesen() As Boolean
         Try
-            reloadDatenbanken()
+            ModPVscout.reloadDatenbanken()
             Return True
         Catch ex As Exception
             Console.WriteLine("Fehler_beim_Einlesen_der_Datenbanken")
