@@ -209,4 +209,58 @@ Partial Public Module ModPVscout
         Return CStr(p_tmpItem).Replace("/param4=", "")
     End Function
 
+    ''' <summary>
+    ''' Der Firmenname, unter dem die Programmordner liegen (Firmenattribut der Assembly).
+    ''' </summary>
+    Private Function getFirmenname() As String
+        Return Application.CompanyName
+    End Function
+
+    ''' <summary>
+    ''' Der Programmname (Produktattribut der Assembly).
+    ''' </summary>
+    Private Function getModulName() As String
+        Return Application.ProductName
+    End Function
+
+    Private Function MergePathes(ByVal p_Pfade As String()) As String
+        Return Galnelio.Helper.IO.CombinePath(p_Pfade)
+    End Function
+
+    ''' <summary>
+    ''' Der Ordner der Protokolle unter dem Programmordner der Anwendungsdaten.
+    ''' </summary>
+    Private Function getLogPfad() As String
+        Return MergePathes(New String() {Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), getFirmenname(), getModulName(), "Log"})
+    End Function
+
+    Private Function get_Language_Token(ByVal p_TextKey As String) As Object
+        Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    Private Function VariableIstBelegt(ByVal p_Wert As String) As Boolean
+        Return Not String.IsNullOrEmpty(p_Wert)
+    End Function
+
+    ''' <summary>
+    ''' Der Inhalt der eingebetteten Ressource, deren Name auf p_Name endet; Nothing, wenn keine.
+    ''' </summary>
+    Private Function GetEmbeddedRessource(ByVal p_Name As String) As Stream
+        Dim l_Assembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
+        For Each l_Name As String In l_Assembly.GetManifestResourceNames()
+            If l_Name.EndsWith(p_Name, StringComparison.OrdinalIgnoreCase) Then Return l_Assembly.GetManifestResourceStream(l_Name)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Der Text zum Textschlüssel in der eingestellten Sprache; mit Werten werden sie in seine
+    ''' Platzhalter ({0}, {1} ...) eingesetzt.
+    ''' </summary>
+    Public Function getSprachtext(ByVal p_TextKey As String, ByVal ParamArray p_Werte() As Object) As String
+        Dim text As String = Galnelio.Sprache.Sprache.getText(p_TextKey)
+        If p_Werte Is Nothing OrElse p_Werte.Length = 0 Then Return text
+        Return String.Format(text, p_Werte)
+    End Function
+
 End Module

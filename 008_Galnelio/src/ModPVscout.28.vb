@@ -305,15 +305,15 @@ Partial Module ModPVscout
 		End If
 
 		'Setzte alle Farben
-		g_FarbeinstellungenDachzeichnung.setzeFarben(frmModGfxRahmen(g_SettingsApplication), frmModGfxFuellung(g_SettingsApplication), frmModDachgaubeRahmen(g_SettingsApplication), frmModDachgaubeFuellung(g_SettingsApplication), frmVerschattungRahmen(g_SettingsApplication), frmVerschattungFuellung(g_SettingsApplication), frmVerschattungAuflast(g_SettingsApplication), frmModDachgaubeFlaeche_O_Rahmen(g_SettingsApplication), frmModDachgaubeFlaeche_O_Fuellung(g_SettingsApplication))
+		g_FarbeinstellungenDachzeichnung.setzeWerteAusSettings(g_SettingsApplication.VerschattungSchattenfarbeSonnenstandSehrHoch, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandHoch, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandNormal, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandNiedrig, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandSehrNiedrig, g_SettingsApplication.TexturSchraegdach, g_SettingsApplication.TexturVerwendenBeiSchraegdach, g_SettingsApplication.TexturFlachdach, g_SettingsApplication.TexturVerwendenBeiFlachdach)
 
 		'####################### Lade das Zuordnungsarray ###########################
-		If g_SettingsApplication.lstFilterModule Is Nothing Then Return True
+		If g_SettingsApplication.PVFilter Is Nothing Then Return True
 
 		' Filters still held in the application settings are moved into the separate filter list.
-		If g_SettingsApplication.lstFilterModule.HatHerstellerFilter OrElse g_SettingsApplication.lstFilterModule.HatModultypFilter OrElse g_SettingsApplication.lstFilterModule.HatLeistungFilter OrElse g_SettingsApplication.lstFilterModule.HatTechnologieFilter OrElse g_SettingsApplication.lstFilterModule.HatSonstigeFilter Then
+		If g_SettingsApplication.PVFilter.HatHerstellerFilter OrElse g_SettingsApplication.PVFilter.HatModultypFilter OrElse g_SettingsApplication.PVFilter.HatLeistungFilter OrElse g_SettingsApplication.PVFilter.HatTechnologieFilter OrElse g_SettingsApplication.PVFilter.HatSonstigeFilter Then
 			'Lade die Zuordnungsliste
-			oZuordnungsliste = readListeFilterModule()
+			oZuordnungsliste = readListeFilterPVModule()
 
 			'Ist die Zuordnungsliste nicht gesetzt, dann neu erzeugen
 			If oZuordnungsliste Is Nothing Then
@@ -321,11 +321,11 @@ Partial Module ModPVscout
 			End If
 
 			'Filterelemente aus Einstellungsdatei
-			oZuordnungsliste.add("Willkommen an Galnelio.", g_SettingsApplication.lstFilterModule)
+			oZuordnungsliste.setFilter("Willkommen an Galnelio.", g_SettingsApplication.PVFilter)
 			' The settings entry is cleared once it has been added, so this move only happens
 			' once. The filter file is written before the settings are saved.
-			g_SettingsApplication.lstFilterModule = Nothing
-			writeListeFilterModule(oZuordnungsliste)
+			g_SettingsApplication.PVFilter = Nothing
+			writeListeFiltePVModule(oZuordnungsliste)
 			g_SettingsApplication.SaveSettings()
 		End If
 

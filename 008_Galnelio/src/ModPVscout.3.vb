@@ -58,6 +58,11 @@ Partial Public Module ModPVscout
         g_dlgSplash.BringToFront()
         '----------Splash End-----------------
 
+        ' Das Programm lebt, bis das Hauptfenster geschlossen wird; ohne Hauptfenster endet es hier.
+        If g_dlgMain IsNot Nothing AndAlso Not g_SplashScreenLicenseNotValid Then
+            System.Windows.Forms.Application.Run(g_dlgMain)
+        End If
+
     End Sub
     '''Erstellung der Artikeldatenbank
     Private Sub erzeugeDCOptimizerDB_ALVAVEL()
@@ -196,6 +201,40 @@ Partial Public Module ModPVscout
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' Initialisierung des linken Panels: die Navigationsschritte und die Firmeneinstellungen, aus
+    ''' denen das Hauptfenster seine Navigation, Farben und Menüpunkte nimmt.
+    ''' </summary>
+    Private Sub initPanelMain()
+        buildNavigation()
+        c_FirmenEinstellungen = doStandardEinstellungenLANDANEX()
+    End Sub
+
+    ''' <summary>
+    ''' Zeigt das Hauptfenster nach einem Lizenzwechsel: Menü und Statusleiste folgen der neuen Lizenz.
+    ''' </summary>
+    Private Sub mainHauptfensterAnzeigen()
+        g_dlgMain.aktualisiereMenue()
+        g_dlgMain.aktualisiereStatusleiste()
+        g_dlgMain.ShowMainForm()
+    End Sub
+
+    ''' <summary>
+    ''' Schreibt den zuletzt gefangenen Fehler (Err) ins Fehlerprotokoll.
+    ''' </summary>
+    Private Sub FehlerProtokollieren()
+        Dim ex As Exception = Err.GetException()
+        If ex Is Nothing Then Return
+        Galnelio.Log.Log.Add(ex.ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Schreibt einen gefangenen Fehler ins Fehlerprotokoll.
+    ''' </summary>
+    Private Sub FirstChanceExceptionhandler(ByVal p_ex As Exception)
+        Galnelio.Log.Log.Add(p_ex.ToString())
     End Sub
 
     Public Sub setStatusMonitorNennleistungDachbelegungInfo(p_MitPVSpeicher As Boolean)

@@ -95,30 +95,30 @@ Partial Public Module ModPVscout
             Return returnValue
         End If
 
-        If g_SettingsApplication.WebProxyVerwenden = False Then
+        If g_SettingsApplication.ProxyServerVerwenden = False Then
             Return returnValue
         End If
 
-        If String.IsNullOrEmpty(g_SettingsApplication.WebProxyIP) = True Then
+        If String.IsNullOrEmpty(g_SettingsApplication.ProxyServerAdresse) = True Then
             Return returnValue
         End If
 
-        If checkIPAdress(g_SettingsApplication.WebProxyIP) = False Then
+        If checkIPAdress(g_SettingsApplication.ProxyServerAdresse) = False Then
             Return returnValue
         End If
 
-        If String.IsNullOrEmpty(g_SettingsApplication.WebProxyIP) = False Then
-            If String.IsNullOrEmpty(g_SettingsApplication.WebProxyIP) = True OrElse String.IsNullOrEmpty(g_SettingsApplication.WebProxyPort) = False Then
+        If String.IsNullOrEmpty(g_SettingsApplication.ProxyServerAdresse) = False Then
+            If String.IsNullOrEmpty(g_SettingsApplication.ProxyServerAdresse) = True OrElse String.IsNullOrEmpty(g_SettingsApplication.ProxyServerPort) = False Then
                 Try
                     ' If the port cannot be converted, the user sees a message and the proxy
                     ' without an address is kept.
-                    returnValue = New Net.WebProxy(g_SettingsApplication.WebProxyIP, CInt(g_SettingsApplication.WebProxyPort))
+                    returnValue = New Net.WebProxy(g_SettingsApplication.ProxyServerAdresse, CInt(g_SettingsApplication.ProxyServerPort))
                 Catch ex As Exception
                     ModMsgBox.MsgBox(getSprachtext("ProxyEinstellungenFehler"), MsgBoxStyle.Exclamation, "", 0UI, 0US, 0)
                 End Try
             Else
                 Try
-                    returnValue = New Net.WebProxy(g_SettingsApplication.WebProxyIP)
+                    returnValue = New Net.WebProxy(g_SettingsApplication.ProxyServerAdresse)
                 Catch ex As Exception
                     ModMsgBox.MsgBox(getSprachtext("ProxyEinstellungenFehler"), MsgBoxStyle.Exclamation, "", 0UI, 0US, 0)
                 End Try
@@ -127,7 +127,7 @@ Partial Public Module ModPVscout
             If returnValue IsNot Nothing Then
                 ' Credentials are attached whenever this point is reached, even if the proxy could
                 ' not be built with the configured address.
-                returnValue.Credentials = New System.Net.NetworkCredential(g_SettingsApplication.WebProxyName, g_SettingsApplication.WebProxyPW)
+                returnValue.Credentials = New System.Net.NetworkCredential(g_SettingsApplication.ProxyServerBenutzer, g_SettingsApplication.ProxyServerPasswort)
             End If
         End If
 
