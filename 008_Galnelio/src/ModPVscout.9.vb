@@ -233,7 +233,7 @@ Partial Public Module ModPVscout
                     ' fourth is optional.
                     If Not String.IsNullOrEmpty(i_Spalten(1)) Then
                         ' A price that cannot be converted is still stored, as 0.
-                        fPreis = ToDecimalOrDefault(i_Spalten(1), 0D)
+                        fPreis = ToDec(i_Spalten(1), 0D)
                         l_Preise.Add(New Galnelio.DbPreise(fArtikelnummer, fPreis))
                     End If
 
