@@ -237,6 +237,28 @@ Partial Public Module ModPVscout
         Galnelio.Log.Log.Add(p_ex.ToString())
     End Sub
 
+    ''' <summary>
+    ''' Die Meldung der Nennleistung, die auf die Dächer passt (aus der Abschätzung der Dachbelegung).
+    ''' </summary>
+    Private Function getStatusMonitorNennleistungSystem(ByVal p_MitPVSpeicher As Boolean) As StatusMonitor.Objekt
+        Return PVscout.ModPVscout.getNennleistungMsgObjekt(getAbgeschaetzteAnzahlModule(p_MitPVSpeicher), p_MitPVSpeicher)
+    End Function
+
+    Private Sub showStatusMonitorObjekt(ByVal p_Sender As Object, ByVal p_Objekt As StatusMonitor.Objekt)
+        StatusMonitor.EventHandling.setStatusMonitorSub(p_Sender, p_Objekt)
+    End Sub
+
+    ''' <summary>
+    ''' Zeigt die Meldung; ohne Meldung wird zurückgesetzt, was der Absender zeigt.
+    ''' </summary>
+    Private Sub showOrClearStatusMonitorObjekt(ByVal p_Sender As Object, ByVal p_Objekt As StatusMonitor.Objekt)
+        If p_Objekt IsNot Nothing Then
+            StatusMonitor.EventHandling.setStatusMonitorSub(p_Sender, p_Objekt)
+        Else
+            StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Objekt)
+        End If
+    End Sub
+
     Public Sub setStatusMonitorNennleistungDachbelegungInfo(p_MitPVSpeicher As Boolean)
 
         Dim tmpObjektInfo As StatusMonitor.Objekt = Nothing

@@ -19,7 +19,7 @@ Partial Public Module ModPVscout
 
 #Region "Methoden allgemein"
     <MethodImplAttribute(MethodImplOptions.NoInlining)> _
-    Private Function getNennleistungMsgObjekt(ByVal p_AbschaetzungDachFlaecheErgebnis As Object, ByVal p_MitPVSpeicher As Boolean) As StatusMonitor.Objekt
+    Friend Function getNennleistungMsgObjekt(ByVal p_AbschaetzungDachFlaecheErgebnis As Object, ByVal p_MitPVSpeicher As Boolean) As StatusMonitor.Objekt
         Dim msgObjektSpeicherError As New StatusMonitor.Objekt(StatusMonitor.Message.DACHZEICHNUNG_PV_SPEICHER_NICHT_MOEGLICH, StatusMonitor.Farbe.OK, StatusMonitor.Show.ALWAYS)
         ' g_projekt must be set before this call. No roof drawing gives no message at all, while a
         ' missing or empty module distribution gives the storage error message.
