@@ -15,6 +15,7 @@ Partial Public Class FrmMain
 
     Public Sub New()
         InitializeComponent()
+        InitializeHauptfenster()
         ' Painting only in WM_PAINT into a back buffer, without background erase, avoids flicker.
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.DoubleBuffer, True)
 

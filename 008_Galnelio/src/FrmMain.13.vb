@@ -44,8 +44,6 @@ Partial Public Class FrmMain
 
 #Region "Events and Handlers"
 
-        Event StandortSetzeZurueckBenutzerHNNAusProjekt As StandortSetzeZurueckBenutzerHNNAusProjektEventHandler
-        Event StandortSchreibeBenutzerHNNInProjekt As StandortSchreibeBenutzerHNNInProjektEventHandler
 
         Private Sub userStandort1_StandortSetzeZurueckBenutzerHNNAusProjekt(sender As Object)
             RaiseEvent StandortSetzeZurueckBenutzerHNNAusProjekt(sender)
@@ -59,7 +57,6 @@ Partial Public Class FrmMain
             RaiseEvent StandortSchreibeBenutzerHNNInProjekt(sender, p_HNN)
         End Sub
 
-        Public Event isOnLoading As isOnLoadingEventHandler
 
         Private Sub userStandort1_isOnLoading(ByRef p_value As Boolean)
             RaiseEvent isOnLoading(p_value)
@@ -67,7 +64,6 @@ Partial Public Class FrmMain
 
 #End Region
 
-        Private m_FirmenEinstellungen As FirmenEinstellungen
 
         ''' <summary>
         ''' Builds the window in a fixed order. Menu visibility is applied after InitMenu, and tab

@@ -48,7 +48,7 @@ Partial Public Class FrmMain
                 ' updater.
                 miUpdateProgramm.Tag = newProgrammVersion.ToString
                 AddHandler miUpdateProgramm.Click, AddressOf miUpdateProgramm_Click
-                Me.miUpdates.DropDownItems.AddRange(New ToolStripItem() {miUpdateProgramm})
+                Me.miUpdate.DropDownItems.AddRange(New ToolStripItem() {miUpdateProgramm})
             End If
 
             If hasNewDatenbank Then
@@ -57,7 +57,7 @@ Partial Public Class FrmMain
                 miUpdateDatenbank.Name = "miUpdateDaten"
                 miUpdateDatenbank.Text = LanguageManagement.getInstance.getString("InternetUpdateDatenbank")
                 AddHandler miUpdateDatenbank.Click, AddressOf miUpdateDatenbank_Click
-                Me.miUpdates.DropDownItems.AddRange(New ToolStripItem() {miUpdateDatenbank})
+                Me.miUpdate.DropDownItems.AddRange(New ToolStripItem() {miUpdateDatenbank})
             End If
 
             If hasNewStandortOnline Then
@@ -66,10 +66,10 @@ Partial Public Class FrmMain
                 miUpdateStandorte.Name = "miUpdateDaten"
                 miUpdateStandorte.Text = String.Format(LanguageManagement.getInstance.getString("hasNewStandortOnline"), anzahlNeueStandorte)
                 AddHandler miUpdateStandorte.Click, AddressOf miUpdateStandorte_Click
-                Me.miUpdates.DropDownItems.AddRange(New ToolStripItem() {miUpdateStandorte})
+                Me.miUpdate.DropDownItems.AddRange(New ToolStripItem() {miUpdateStandorte})
             End If
 
-            Me.miUpdates.Visible = True
+            Me.miUpdate.Visible = True
 
             ' Answering Yes starts one update run covering every kind found. No skips it, but the
             ' menu items stay available.
@@ -77,8 +77,8 @@ Partial Public Class FrmMain
                 ModPVscout.InternetUpdateStarten(Me, hasNewProgramm, newProgrammVersion.ToString, hasNewDatenbank, hasNewStandortOnline)
             End If
         Else
-            Me.miUpdates.DropDownItems.Clear()
-            Me.miUpdates.Visible = False
+            Me.miUpdate.DropDownItems.Clear()
+            Me.miUpdate.Visible = False
         End If
     End Sub
 
@@ -128,24 +128,24 @@ Partial Public Class FrmMain
             m_wizardTable = New List(Of String())
         End If
         If p_groupName = "" Then
-            Me.navHauptmenue.AddMenueItem(p_ctrlTextKey, p_ctrlName)
-            Me.navRegisterkarten.AddUserSubNavItemGroup(New UserSubNavItemGroup(p_ctrlName))
+            Me.navRegisterkarten.AddRegisterkarte(p_ctrlTextKey, p_ctrlName)
+            Me.navUserSubNavContainer.AddUserSubNavItemGroup(New UserSubNavItemGroup(p_ctrlName))
         Else
-            Dim posGroup As Integer = Me.navRegisterkarten.IndexOf(p_groupName)
+            Dim posGroup As Integer = Me.navUserSubNavContainer.IndexOfUserSubNavItemGroup(p_groupName)
 
             ' Items whose group has not been added yet are dropped without notice.
             If posGroup <> -1 Then
                 If p_parentNameSecondLevelCtrl = "" Then
-                    Me.navRegisterkarten.Item(posGroup).AddUserSubNavItemSecondLevel(p_ctrlTextKey, p_ctrlName)
+                    Me.navUserSubNavContainer.GetUserSubNavItemGroup(posGroup).AddUserSubNavItem(p_ctrlTextKey, p_ctrlName)
                     ' Wizard rows hold text key, control name, isDialog as "True"/"False" and
                     ' group name. A fifth field appears only for third-level items. Main menu
                     ' entries get no row.
                     m_wizardTable.Add(New String() {p_ctrlTextKey, p_ctrlName, p_isDialog.ToString(), p_groupName})
                 Else
-                    Me.navRegisterkarten.Item(posGroup).AddUserSubNavItemSecondLevel(p_ctrlTextKey, p_ctrlName, p_parentNameSecondLevelCtrl, p_isDialog)
+                    Me.navUserSubNavContainer.GetUserSubNavItemGroup(posGroup).AddUserSubNavItemSecondLevel(p_ctrlTextKey, p_ctrlName, p_parentNameSecondLevelCtrl, p_isDialog)
                     ' The parent must already be in this group; its userControlName goes into the
                     ' fifth field.
-                    m_wizardTable.Add(New String() {p_ctrlTextKey, p_ctrlName, p_isDialog.ToString(), p_groupName, DirectCast(Me.navRegisterkarten.Item(posGroup).getUserSubNavItem(p_parentNameSecondLevelCtrl), UserSubNavItem).userControlName})
+                    m_wizardTable.Add(New String() {p_ctrlTextKey, p_ctrlName, p_isDialog.ToString(), p_groupName, DirectCast(Me.navUserSubNavContainer.GetUserSubNavItemGroup(posGroup).getUserSubNavItem(p_parentNameSecondLevelCtrl), UserSubNavItem).userControlName})
                 End If
             End If
         End If

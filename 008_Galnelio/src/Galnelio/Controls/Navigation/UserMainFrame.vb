@@ -480,6 +480,31 @@ Partial Public Class UserMainFrame
         Me.Elements.Add(key, item)
     End Sub
 
+    ''' <summary>
+    ''' Zeigt das Inhaltscontrol p_name (Schlüssel in Elements, Name oder Typname) und blendet die
+    ''' übrigen aus; ohne passendes Control bleibt alles, wie es ist.
+    ''' </summary>
+    Public Sub setAktive(ByVal p_name As String, Optional ByVal p_key As String = "")
+        Dim aktiv As UserControl = Nothing
+        If Me.Elements Is Nothing Then Exit Sub
+        For Each eintrag As DictionaryEntry In Me.Elements
+            Dim ctrl As UserControl = TryCast(eintrag.Value, UserControl)
+            If ctrl IsNot Nothing AndAlso (CStr(eintrag.Key) = p_name OrElse ctrl.Name = p_name OrElse ctrl.GetType().Name = p_name OrElse ctrl.GetType().FullName = p_name) Then
+                aktiv = ctrl
+                Exit For
+            End If
+        Next
+        If aktiv Is Nothing Then Exit Sub
+        For Each eintrag As DictionaryEntry In Me.Elements
+            If eintrag.Value IsNot aktiv Then CType(eintrag.Value, Control).Visible = False
+        Next
+        aktiv.Visible = True
+        aktiv.BringToFront()
+        Me.AktiveName = aktiv.Name
+        Me.SelectedElement = aktiv
+        RaiseEvent SelectedIDChanged(p_name, p_key, TryCast(aktiv, IControlUserMainFrame))
+    End Sub
+
     ''' <summary>Setzt einige Standardwerte.</summary>
     ''' <param name="p_Ctrl">Control, das positioniert werden soll.</param>
     ''' <param name="p_name">Text (string) für Menü über dem Control.</param>

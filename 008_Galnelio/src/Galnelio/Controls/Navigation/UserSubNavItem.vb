@@ -73,6 +73,30 @@ Partial Public Class UserSubNavItem
 
     Public UserSubNavItems As List(Of UserSubNavItem)
 
+    ''' <summary>Eintrag der ersten Ebene einer Gruppe.</summary>
+    Public Sub New(ByVal p_itemKey As String, ByVal p_userControlName As String, ByVal p_ParentGroup As UserSubNavItemGroup)
+        Me.ItemKey = p_itemKey
+        Me.userControlName = p_userControlName
+        Me.m_ParentGroup = p_ParentGroup
+        Me.m_IsFirstLever = True
+        Me.UserSubNavItems = New List(Of UserSubNavItem)
+        Me.m_With = Me.Width
+        Me.setColors()
+    End Sub
+
+    ''' <summary>Eintrag der zweiten Ebene unter p_ParentItem.</summary>
+    Public Sub New(ByVal p_itemKey As String, ByVal p_userControlName As String, ByVal p_ParentItem As UserSubNavItem, Optional ByVal p_isDialog As Boolean = False)
+        Me.ItemKey = p_itemKey
+        Me.userControlName = p_userControlName
+        Me.m_ParentItem = p_ParentItem
+        Me.m_ParentGroup = p_ParentItem.m_ParentGroup
+        Me.m_IsFirstLever = False
+        Me.m_isDialog = p_isDialog
+        Me.UserSubNavItems = New List(Of UserSubNavItem)
+        Me.m_With = Me.Width
+        Me.setColors()
+    End Sub
+
     ''' <summary>
     ''' Keys must be unique among the children: a duplicate key returns False and adds nothing. New
     ''' children are placed in the parent group's Controls, not inside this item.

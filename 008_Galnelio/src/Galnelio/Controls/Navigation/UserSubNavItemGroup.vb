@@ -8,6 +8,12 @@ Public Class UserSubNavItemGroup
     Private m_UserSubNavItems As List(Of UserSubNavItem)
     Private m_LastItem As UserSubNavItem
 
+    ''' <summary>Gruppe mit dem Namen p_Name (so findet IndexOfUserSubNavItemGroup sie).</summary>
+    Public Sub New(ByVal p_Name As String)
+        Me.Name = p_Name
+        Me.m_UserSubNavItems = New List(Of UserSubNavItem)
+    End Sub
+
     Public ReadOnly Property ItemList() As List(Of UserSubNavItem)
         Get
             Return m_UserSubNavItems

@@ -1,0 +1,317 @@
+Imports Galnelio.Controls.Navigation
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>Ist eine Projektansicht aktiv (siehe setAnsichtAktiv)?</summary>
+    Private m_AnsichtAktiv As Boolean
+
+    ''' <summary>Kopfzeile, Navigationsleiste und Dachvarianten-Panels, die New() einrichtet.</summary>
+    Friend WithEvents pnl_Kopfzeile As Galnelio.Controls.Panel
+    Friend WithEvents pnl_Navigation As Galnelio.Controls.Panel
+    Friend WithEvents pnl_Dachvariante_DachbelegungStart As Galnelio.Controls.Panel
+    Friend WithEvents pnl_Dachvariante_Auflastplanung As Galnelio.Controls.Panel
+
+#Region "Hauptfenster aufbauen"
+
+    ''' <summary>
+    ''' Legt die Menüleiste menuBarMI mit den Einträgen mI*, die Statusleiste statusBarSI und die
+    ''' Navigationscontainer an, setzt sie ins Fenster und verbindet die Click-Routinen der Einträge.
+    ''' </summary>
+    Private Sub InitializeHauptfenster()
+
+        Me.SuspendLayout()
+
+        Me.pnl_Kopfzeile = New Galnelio.Controls.Panel()
+        Me.pnl_Navigation = New Galnelio.Controls.Panel()
+        Me.pnl_Dachvariante_DachbelegungStart = New Galnelio.Controls.Panel()
+        Me.pnl_Dachvariante_Auflastplanung = New Galnelio.Controls.Panel()
+
+        '--- Menüleiste
+        Me.menuBarMI = New Galnelio.Controls.MenuStrip()
+        Me.menuBarMI.Name = "menuBarMI"
+
+        Me.mIDatei = neuerHauptmenuePunkt("mIDatei")
+        Me.mIDateiProjektNeu = neuerMenuePunkt("mIDateiProjektNeu")
+        Me.miDateiProjektOeffnenPVscout = neuerMenuePunkt("miDateiProjektOeffnenPVscout")
+        Me.mIDateiProjektSpeichern = neuerMenuePunkt("mIDateiProjektSpeichern")
+        Me.mIDateiSpeichernUnter = neuerMenuePunkt("mIDateiSpeichernUnter")
+        Me.mIDateiSepExport = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIDateiExport = neuerMenuePunkt("mIDateiExport")
+        Me.mIDateiExport_Quavitec = neuerMenuePunkt("mIDateiExport_Quavitec")
+        Me.mIDateiExport_Velterex = neuerMenuePunkt("mIDateiExport_Velterex")
+        Me.mIDateiExport_ZenlalioArtikelstamm = neuerMenuePunkt("mIDateiExport_ZenlalioArtikelstamm")
+        Me.mIDateiExport_Obrotor = neuerMenuePunkt("mIDateiExport_Obrotor")
+        Me.mIDateiExportPVscoutStueckliste = neuerMenuePunkt("mIDateiExportPVscoutStueckliste")
+        Me.mIDateiExportPVscoutBestellliste = neuerMenuePunkt("mIDateiExportPVscoutBestellliste")
+        Me.mIDateiExportCADDatei = neuerMenuePunkt("mIDateiExportCADDatei")
+        Me.mIDateiExportPVModuleiPad = neuerMenuePunkt("mIDateiExportPVModuleiPad")
+        Me.mIDateiSepImport = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIDateiImport = neuerMenuePunkt("mIDateiImport")
+        Me.mIDateiImport_pv_web_Projekt = neuerMenuePunkt("mIDateiImport_pv_web_Projekt")
+        Me.mIDateiImportIpadDaten = neuerMenuePunkt("mIDateiImportIpadDaten")
+        Me.mIDateiSepProjektVerlauf = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIDateiProjektVerlauf = neuerMenuePunkt("mIDateiProjektVerlauf")
+        Me.mIDateiSepDrucken = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIDateiDruckenVorschau = neuerMenuePunkt("mIDateiDruckenVorschau")
+        Me.mIDateiProjektDrucken = neuerMenuePunkt("mIDateiProjektDrucken")
+        Me.mIDateiERPBestellungAbschliessen = neuerMenuePunkt("mIDateiERPBestellungAbschliessen")
+        Me.mIDateiSepBeenden = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIDateiBeenden = neuerMenuePunkt("mIDateiBeenden")
+
+        Me.mIBearbeiten = neuerHauptmenuePunkt("mIBearbeiten")
+        Me.mIBearbeitenDatenbanken = neuerMenuePunkt("mIBearbeitenDatenbanken")
+        Me.mIBearbeitenDatenbankenPVModule = neuerMenuePunkt("mIBearbeitenDatenbankenPVModule")
+        Me.mIBearbeitenDatenbankenPVSpeicher = neuerMenuePunkt("mIBearbeitenDatenbankenPVSpeicher")
+        Me.mIBearbeitenDatenbankenWechselrichter = neuerMenuePunkt("mIBearbeitenDatenbankenWechselrichter")
+        Me.mIBearbeitenDatenbankenKundendaten = neuerMenuePunkt("mIBearbeitenDatenbankenKundendaten")
+        Me.mIBearbeitenDatenbankenAnsprechpartner = neuerMenuePunkt("mIBearbeitenDatenbankenAnsprechpartner")
+        Me.mIBearbeitenDatenbankenModulverteiler = neuerMenuePunkt("mIBearbeitenDatenbankenModulverteiler")
+        Me.mIBearbeitenDatenbankenAngebotsdaten = neuerMenuePunkt("mIBearbeitenDatenbankenAngebotsdaten")
+
+        Me.mIAnsicht = neuerHauptmenuePunkt("mIAnsicht")
+
+        Me.mIEinstellungen = neuerHauptmenuePunkt("mIEinstellungen")
+        Me.mIEinstellungenProgramm = neuerMenuePunkt("mIEinstellungenProgramm")
+        Me.mIEinstellungenProxy = neuerMenuePunkt("mIEinstellungenProxy")
+        Me.mIEinstellungenProjekt = neuerMenuePunkt("mIEinstellungenProjekt")
+        Me.mIEinstellungenBenutzer = neuerMenuePunkt("mIEinstellungenBenutzer")
+        Me.mIEinstellungenStueckliste = neuerMenuePunkt("mIEinstellungenStueckliste")
+        Me.mIEinstellungenAnwenderdaten = neuerMenuePunkt("mIEinstellungenAnwenderdaten")
+        Me.mIEinstellungenSepLanguage = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIEinstellungenLanguage = New Galnelio.Controls.Menue.ToolStripMenuItemLanguageEntry()
+        Me.mIEinstellungenLanguage.Name = "mIEinstellungenLanguage"
+
+        Me.mIHilfe = neuerHauptmenuePunkt("mIHilfe")
+        Me.mIHilfeHandbuch = neuerMenuePunkt("mIHilfeHandbuch")
+        Me.mIHilfeAufnahmebogen = neuerMenuePunkt("mIHilfeAufnahmebogen")
+        Me.mIHilfeAufnahmebogenErgaenzung = neuerMenuePunkt("mIHilfeAufnahmebogenErgaenzung")
+        Me.mIHilfeChangelog = neuerMenuePunkt("mIHilfeChangelog")
+        Me.mIHilfeSep1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIHilfeInternetUpdate = neuerMenuePunkt("mIHilfeInternetUpdate")
+        Me.mIHilfeSep2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIHilfeLinks = neuerMenuePunkt("mIHilfeLinks")
+        Me.mIHilfeLinksWebShop = neuerMenuePunkt("mIHilfeLinksWebShop")
+        Me.mIHilfeLinksPVscoutInternetseite = neuerMenuePunkt("mIHilfeLinksPVscoutInternetseite")
+        Me.miHilfeSupport = neuerMenuePunkt("miHilfeSupport")
+        Me.miHilfeSupportTeamViewer = neuerMenuePunkt("miHilfeSupportTeamViewer")
+        Me.mIHilfeSep3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mIHilfeLizenzverwaltung = neuerMenuePunkt("mIHilfeLizenzverwaltung")
+        Me.mIHilfeEula = neuerMenuePunkt("mIHilfeEula")
+        Me.mIHilfeInfo = neuerMenuePunkt("mIHilfeInfo")
+
+        ' prepareMenueBarNewUpdates füllt miUpdate und blendet es erst ein, wenn es Neues gibt.
+        Me.miUpdate = neuerHauptmenuePunkt("miUpdate")
+        Me.miUpdate.Visible = False
+        Me.miDachauswahl = neuerHauptmenuePunkt("miDachauswahl")
+        Me.miDachauswahl.Visible = False
+
+        Me.mIDateiExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDateiExport_Quavitec, Me.mIDateiExport_Velterex, Me.mIDateiExport_ZenlalioArtikelstamm, Me.mIDateiExport_Obrotor, Me.mIDateiExportPVscoutStueckliste, Me.mIDateiExportPVscoutBestellliste, Me.mIDateiExportCADDatei, Me.mIDateiExportPVModuleiPad})
+        Me.mIDateiImport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDateiImport_pv_web_Projekt, Me.mIDateiImportIpadDaten})
+        Me.mIDatei.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDateiProjektNeu, Me.miDateiProjektOeffnenPVscout, Me.mIDateiProjektSpeichern, Me.mIDateiSpeichernUnter, Me.mIDateiSepExport, Me.mIDateiExport, Me.mIDateiSepImport, Me.mIDateiImport, Me.mIDateiSepProjektVerlauf, Me.mIDateiProjektVerlauf, Me.mIDateiSepDrucken, Me.mIDateiDruckenVorschau, Me.mIDateiProjektDrucken, Me.mIDateiERPBestellungAbschliessen, Me.mIDateiSepBeenden, Me.mIDateiBeenden})
+        Me.mIBearbeitenDatenbanken.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIBearbeitenDatenbankenPVModule, Me.mIBearbeitenDatenbankenPVSpeicher, Me.mIBearbeitenDatenbankenWechselrichter, Me.mIBearbeitenDatenbankenKundendaten, Me.mIBearbeitenDatenbankenAnsprechpartner, Me.mIBearbeitenDatenbankenModulverteiler, Me.mIBearbeitenDatenbankenAngebotsdaten})
+        Me.mIBearbeiten.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIBearbeitenDatenbanken})
+        Me.mIEinstellungen.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIEinstellungenProgramm, Me.mIEinstellungenProxy, Me.mIEinstellungenProjekt, Me.mIEinstellungenBenutzer, Me.mIEinstellungenStueckliste, Me.mIEinstellungenAnwenderdaten, Me.mIEinstellungenSepLanguage, Me.mIEinstellungenLanguage})
+        Me.mIHilfeLinks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIHilfeLinksWebShop, Me.mIHilfeLinksPVscoutInternetseite})
+        Me.miHilfeSupport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.miHilfeSupportTeamViewer})
+        Me.mIHilfe.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIHilfeHandbuch, Me.mIHilfeAufnahmebogen, Me.mIHilfeAufnahmebogenErgaenzung, Me.mIHilfeChangelog, Me.mIHilfeSep1, Me.mIHilfeInternetUpdate, Me.mIHilfeSep2, Me.mIHilfeLinks, Me.miHilfeSupport, Me.mIHilfeSep3, Me.mIHilfeLizenzverwaltung, Me.mIHilfeEula, Me.mIHilfeInfo})
+        Me.menuBarMI.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDatei, Me.mIBearbeiten, Me.mIAnsicht, Me.mIEinstellungen, Me.mIHilfe, Me.miUpdate, Me.miDachauswahl})
+
+        AddHandler Me.mIDateiProjektNeu.Click, AddressOf mIDateiProjektNeu_Click
+        AddHandler Me.miDateiProjektOeffnenPVscout.Click, AddressOf miDateiProjektOeffnenPVscout_click
+        AddHandler Me.mIDateiProjektSpeichern.Click, AddressOf mIDateiProjektSpeichern_Click
+        AddHandler Me.mIDateiSpeichernUnter.Click, AddressOf mIDateiSpeichernUnter_Click
+        AddHandler Me.mIDateiExport_Quavitec.Click, AddressOf mIDateiExport_Quavitec_Click
+        AddHandler Me.mIDateiExport_Velterex.Click, AddressOf mIDateiExport_Velterex_Click
+        AddHandler Me.mIDateiExport_Obrotor.Click, AddressOf mIDateiExport_Obrotor_Click
+        AddHandler Me.mIDateiExportPVscoutStueckliste.Click, AddressOf mIDateiExportPVscoutStueckliste_Click
+        AddHandler Me.mIDateiExportPVscoutBestellliste.Click, AddressOf mIDateiExportPVscoutBestellliste_Click
+        AddHandler Me.mIDateiExportCADDatei.Click, AddressOf mIDateiExportCADDatei_Click
+        AddHandler Me.mIDateiExportPVModuleiPad.Click, AddressOf mIDateiExportPVModuleiPad_Click
+        AddHandler Me.mIDateiImport_pv_web_Projekt.Click, AddressOf mIDateiImport_pv_web_Projekt_Click
+        AddHandler Me.mIDateiImportIpadDaten.Click, AddressOf mIDateiImportIpadDaten_Click
+        AddHandler Me.mIDateiDruckenVorschau.Click, AddressOf mIDateiDruckenVorschau_Click
+        AddHandler Me.mIDateiProjektDrucken.Click, AddressOf mIDateiProjektDrucken_Click
+        AddHandler Me.mIDateiERPBestellungAbschliessen.Click, AddressOf mIERPBestellungAbschliessen_Click
+        AddHandler Me.mIDateiBeenden.Click, AddressOf mIProjektBeenden_Click
+        AddHandler Me.mIBearbeitenDatenbankenPVModule.Click, AddressOf mIBearbeitenDatenbankenPVModule_Click
+        AddHandler Me.mIBearbeitenDatenbankenPVSpeicher.Click, AddressOf mIBearbeitenDatenbankenPVSpeicher_Click
+        AddHandler Me.mIBearbeitenDatenbankenWechselrichter.Click, AddressOf mIBearbeitenDatenbankenWechselrichter_Click
+        AddHandler Me.mIBearbeitenDatenbankenKundendaten.Click, AddressOf mIBearbeitenDatenbankenKundendaten_Click
+        AddHandler Me.mIBearbeitenDatenbankenAnsprechpartner.Click, AddressOf mIBearbeitenDatenbankenAnsprechpartner_Click
+        AddHandler Me.mIBearbeitenDatenbankenModulverteiler.Click, AddressOf mIBearbeitenDatenbankenModulverteiler_Click
+        AddHandler Me.mIBearbeitenDatenbankenAngebotsdaten.Click, AddressOf mIBearbeitenDatenbankenAngebotsdaten_Click
+        AddHandler Me.mIEinstellungenProgramm.Click, AddressOf mIEinstellungenProgramm_Click
+        AddHandler Me.mIEinstellungenProxy.Click, AddressOf mIEinstellungenProxy_Click
+        AddHandler Me.mIEinstellungenStueckliste.Click, AddressOf mIEinstellungenStueckliste_Click
+        AddHandler Me.mIEinstellungenAnwenderdaten.Click, AddressOf mIEinstellungenAnwenderdaten_Click
+        AddHandler Me.mIHilfeHandbuch.Click, AddressOf mIHilfePVscout_Click
+        AddHandler Me.mIHilfeAufnahmebogen.Click, AddressOf mIHilfeAufnahmebogen_Click
+        AddHandler Me.mIHilfeAufnahmebogenErgaenzung.Click, AddressOf mIHilfeAufnahmebogenErgaenzung_Click
+        AddHandler Me.mIHilfeChangelog.Click, AddressOf mIHilfeChangelog_Click
+        AddHandler Me.mIHilfeInternetUpdate.Click, AddressOf mIHilfeInternetUpdate_Click
+        AddHandler Me.mIHilfeLinksWebShop.Click, AddressOf mIHilfeLinksWebShop_Click
+        AddHandler Me.mIHilfeLinksPVscoutInternetseite.Click, AddressOf mIHilfeLinksPVscoutInternetseite_Click
+        AddHandler Me.miHilfeSupportTeamViewer.Click, AddressOf miHilfeSupportTeamViewer_Click
+        AddHandler Me.mIHilfeLizenzverwaltung.Click, AddressOf mIHilfeLizenzverwaltung_Click
+        AddHandler Me.mIHilfeEula.Click, AddressOf mIHilfeEula_Click
+        AddHandler Me.mIHilfeInfo.Click, AddressOf mIHilfeInfo_Click
+        AddHandler Me.miDachauswahl.DropDownOpened, AddressOf miDachauswahl_DropDownOpened
+        AddHandler Me.miDachauswahl.DropDownItemClicked, AddressOf miDachauswahl_DropDownItemClicked
+
+        '--- Statusleiste
+        Me.statusBarSI = New Galnelio.Controls.StatusStrip()
+        Me.statusBarSI.Name = "statusBarSI"
+        Me.sIStandort = New Galnelio.Controls.ToolStripStatusLabel()
+        Me.sIStandort.Name = "sIStandort"
+        Me.sIPVGenerator = New Galnelio.Controls.ToolStripStatusLabelMaskedLanguage()
+        Me.sIPVGenerator.Name = "sIPVGenerator"
+        Me.sINavigationsBereich = New Galnelio.Controls.ToolStripStatusLabel()
+        Me.sINavigationsBereich.Name = "sINavigationsBereich"
+        Me.sINavigationsBereich.Spring = True
+        Me.sIeMailLink = New Galnelio.Controls.ToolStripStatusLabel()
+        Me.sIeMailLink.Name = "sIeMailLink"
+        Me.statusBarSI.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sIStandort, Me.sIPVGenerator, Me.sINavigationsBereich, Me.sIeMailLink})
+        AddHandler Me.sIeMailLink.Click, AddressOf sIeMailLink_Click
+
+        '--- Navigation: Registerkarten (Schritte), Unternavigation, Hilfebereich und Inhaltsbereich
+        Me.navRegisterkarten = New Galnelio.Controls.Navigation.RegisterkartenScrollable()
+        Me.navRegisterkarten.Name = "navRegisterkarten"
+        Me.navRegisterkarten.Dock = DockStyle.Top
+        Me.navUserSubNavContainer = New Galnelio.Controls.Navigation.UserSubNav()
+        Me.navUserSubNavContainer.Name = "navUserSubNavContainer"
+        Me.navUserSubNavContainer.Dock = DockStyle.Top
+        Me.navUserHelpFrameUserContainer = New Galnelio.Controls.Navigation.UserHelpFrame()
+        Me.navUserHelpFrameUserContainer.Name = "navUserHelpFrameUserContainer"
+        Me.navUserHelpFrameUserContainer.Dock = DockStyle.Right
+        Me.subNavUserSubNavHistory = New Galnelio.Controls.Navigation.UserSubNavHistory()
+        Me.subNavUserSubNavHistory.Dock = DockStyle.Top
+        Me.subNavUserStatusMonitor = New Galnelio.Controls.StatusMonitor.UserControl()
+        Me.subNavUserStatusMonitor.Dock = DockStyle.Top
+        Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
+        Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
+        Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
+        ' UserSubNavItem sucht den Inhaltsbereich unter dem leeren Namen.
+        Me.navUserMainFrameUserContainer.Name = ""
+        Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
+
+        ' Angedockt wird vom zuletzt hinzugefügten Control an: Menü ganz oben, Statusleiste unten,
+        ' der Inhaltsbereich füllt den Rest.
+        Me.Controls.Add(Me.navUserMainFrameUserContainer)
+        Me.Controls.Add(Me.navUserHelpFrameUserContainer)
+        Me.Controls.Add(Me.navUserSubNavContainer)
+        Me.Controls.Add(Me.navRegisterkarten)
+        Me.Controls.Add(Me.menuBarMI)
+        Me.Controls.Add(Me.statusBarSI)
+        Me.MainMenuStrip = Me.menuBarMI
+
+        AddHandler Me.Load, AddressOf FrmMain_Load
+        AddHandler Me.Shown, AddressOf FrmMain_Shown
+        AddHandler Me.KeyDown, AddressOf FrmMain_KeyDown
+        AddHandler Me.KeyUp, AddressOf FrmMain_KeyUp
+
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Private Function neuerHauptmenuePunkt(ByVal p_name As String) As Galnelio.Controls.Menue.ToolStripTopMenuItemLanguage
+        Dim menuePunkt As New Galnelio.Controls.Menue.ToolStripTopMenuItemLanguage()
+        menuePunkt.Name = p_name
+        menuePunkt.TextKey = p_name
+        Return menuePunkt
+    End Function
+
+    Private Function neuerMenuePunkt(ByVal p_name As String) As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+        Dim menuePunkt As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage()
+        menuePunkt.Name = p_name
+        menuePunkt.TextKey = p_name
+        Return menuePunkt
+    End Function
+
+#End Region
+
+#Region "Start: initialisieren, Ansicht, Menü, Statusleiste"
+
+    ''' <summary>
+    ''' Bindet die Behandlungsroutinen von ModPVscout an die Events dieses Fensters, holt die
+    ''' Firmeneinstellungen und baut daraus die Navigation; füllt den Projektverlauf.
+    ''' </summary>
+    Public Sub initialisieren()
+        Dim einstellungen As FirmenEinstellungen = Nothing
+
+        ModPVscout.HauptfensterEventsAnbinden(Me)
+
+        RaiseEvent initFirmenEinstellung(Me, EventArgs.Empty, einstellungen)
+        m_FirmenEinstellungen = einstellungen
+        If m_FirmenEinstellungen IsNot Nothing Then
+            Me.buildNavigation()
+        End If
+
+        Me.LoadProjektVerlauf()
+    End Sub
+
+    ''' <summary>
+    ''' Schaltet die Projektansicht (Navigation, Inhaltsbereich und die Menüpunkte, die ein Projekt
+    ''' brauchen) aktiv oder inaktiv.
+    ''' </summary>
+    Public Sub setAnsichtAktiv(ByVal p_aktiv As Boolean)
+        m_AnsichtAktiv = p_aktiv
+        Me.navRegisterkarten.Enabled = p_aktiv
+        Me.navUserSubNavContainer.Enabled = p_aktiv
+        Me.navUserMainFrameUserContainer.Enabled = p_aktiv
+        Me.aktualisiereMenue()
+    End Sub
+
+    ''' <summary>Menüpunkte, die ein aktives Projekt brauchen, folgen der Ansicht.</summary>
+    Public Sub aktualisiereMenue()
+        Me.mIDateiProjektSpeichern.Enabled = m_AnsichtAktiv
+        Me.mIDateiSpeichernUnter.Enabled = m_AnsichtAktiv
+        Me.mIDateiExport.Enabled = m_AnsichtAktiv
+        Me.mIDateiDruckenVorschau.Enabled = m_AnsichtAktiv
+        Me.mIDateiProjektDrucken.Enabled = m_AnsichtAktiv
+        Me.mIDateiERPBestellungAbschliessen.Enabled = m_AnsichtAktiv
+        Me.mIEinstellungenProjekt.Enabled = m_AnsichtAktiv
+        Me.mIDateiProjektVerlauf.Enabled = Me.mIDateiProjektVerlauf.DropDownItems.Count > 0
+    End Sub
+
+    ''' <summary>Standort des Projekts und aktiver Navigationsbereich in der Statusleiste.</summary>
+    Public Sub aktualisiereStatusleiste()
+        If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.Standort IsNot Nothing Then
+            Me.sIStandort.Text = ModPVscout.g_projekt.Standort.Land
+        Else
+            Me.sIStandort.Text = ""
+        End If
+        Me.sINavigationsBereich.Text = Me.navUserMainFrameUserContainer.AktiveName
+    End Sub
+
+    ''' <summary>Zeigt das Hauptfenster (nach dem Splash).</summary>
+    Public Sub ShowMainForm()
+        Me.Show()
+        Me.Activate()
+    End Sub
+
+#End Region
+
+#Region "Schritte öffnen"
+
+    ''' <summary>Zeigt die Maske p_ctrlName im Inhaltsbereich.</summary>
+    Public Sub ShowUserCtrl(ByVal p_ctrlName As String, ByVal p_VonHistory As Boolean)
+        Me.navUserMainFrameUserContainer.setAktive(p_ctrlName)
+        If Not p_VonHistory Then
+            Me.navUserSubNavContainer.SetUnterbereichActive(p_ctrlName)
+        End If
+        Me.aktualisiereStatusleiste()
+    End Sub
+
+    ''' <summary>Zeigt die Maske p_ctrlName in p_frame (dem Inhaltsbereich eines Registers).</summary>
+    Public Sub AddRegisterWindowCtrl(ByVal p_frame As Control, ByVal p_ctrlName As String)
+        Dim frame As UserMainFrame = TryCast(p_frame, UserMainFrame)
+        If frame Is Nothing Then frame = Me.navUserMainFrameUserContainer
+        frame.setAktive(p_ctrlName)
+        Me.aktualisiereStatusleiste()
+    End Sub
+
+#End Region
+
+End Class
