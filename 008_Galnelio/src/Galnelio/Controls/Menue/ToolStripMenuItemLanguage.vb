@@ -37,8 +37,8 @@ Public Class ToolStripMenuItemLanguage
     ''' One body serves both interfaces and re-reads the caption and tooltip from the stored keys.
     ''' </summary>
     Public Sub setLanguage() Implements IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
-        Me.Text = PVscout.Sprache.Sprache.getText(Me.TextKey)
-        Me.ToolTipText = PVscout.Sprache.Sprache.getText(Me.ToolTipTextKey)
+        Me.Text = Global.PVscout.Sprache.Sprache.getText(Me.TextKey)
+        Me.ToolTipText = Global.PVscout.Sprache.Sprache.getText(Me.ToolTipTextKey)
     End Sub
 
     Private m_textKey As String
@@ -50,7 +50,7 @@ Public Class ToolStripMenuItemLanguage
             m_textKey = value
             ' The key is translated on assignment, so the caption is correct before any language
             ' switch.
-            Me.Text = PVscout.Sprache.Sprache.getText(m_textKey)
+            Me.Text = Global.PVscout.Sprache.Sprache.getText(m_textKey)
         End Set
     End Property
 
@@ -69,7 +69,7 @@ Public Class ToolStripMenuItemLanguage
         End Get
         Set(ByVal value As String)
             m_toolTipTextKey = value
-            Me.ToolTipText = PVscout.Sprache.Sprache.getText(m_toolTipTextKey)
+            Me.ToolTipText = Global.PVscout.Sprache.Sprache.getText(m_toolTipTextKey)
         End Set
     End Property
 

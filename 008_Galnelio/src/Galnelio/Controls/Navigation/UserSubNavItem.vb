@@ -193,14 +193,14 @@ Partial Public Class UserSubNavItem
                                 g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, 0, Me.m_With - 1, Me.Height - 1))
                                 ' A rectangle 2 px taller moves the centered text down by 1 px.
                                 ' Example: with Height 30 the center is 16 instead of 15.
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushAktivForecolor, New RectangleF(0, 0, Me.Width, Me.Height + 2), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushAktivForecolor, New RectangleF(0, 0, Me.Width, Me.Height + 2), sf)
                             Case False
                                 g.FillRectangle(Me.m_brushHighlightBackcolor, New Rectangle(0, 0, Me.m_With, Me.Height))
                                 g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, 0, Me.m_With - 1, Me.Height - 1))
                                 ' Starting the text box at m_padding and shrinking it by the same
                                 ' amount moves the centered text down by half the padding.
                                 ' Example: padding 4 and Height 30 put the center at 17.
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
                         End Select
                         ' Two rows of the highlight pen, at y 1 and 2, form a top accent across
                         ' the whole width.
@@ -213,12 +213,12 @@ Partial Public Class UserSubNavItem
                         g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, Me.m_padding, Me.m_With - 1, Me.Height - 2 * Me.m_padding))
                         Select Case Me.m_MouseOut
                             Case True
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOutForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOutForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
                             Case False
                                 ' On hover the full-height highlight is drawn over the inset band.
                                 g.FillRectangle(Me.m_brushHighlightBackcolor, New Rectangle(0, 0, Me.m_With, Me.Height))
                                 g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, 0, Me.m_With - 1, Me.Height - 1))
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
                         End Select
                     End If
                 Else
@@ -227,17 +227,17 @@ Partial Public Class UserSubNavItem
                         g.DrawLine(Me.m_PenAktiveHighlightBorderColor, 0, 1, Me.m_With, 1)
                         g.DrawLine(Me.m_PenAktiveHighlightBorderColor, 0, 2, Me.m_With, 2)
                         g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, 0, Me.m_With - 1, Me.Height - 1))
-                        g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushAktivForecolor, New RectangleF(0, 0, Me.Width, Me.Height + 2), sf)
+                        g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushAktivForecolor, New RectangleF(0, 0, Me.Width, Me.Height + 2), sf)
                     Else
                         g.FillRectangle(Me.m_BrushDefaultBackcolor, New Rectangle(0, Me.m_padding, Me.m_With, Me.Height - 2 * Me.m_padding))
                         g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, Me.m_padding, Me.m_With - 1, Me.Height - 2 * Me.m_padding))
                         Select Case Me.m_MouseOut
                             Case True
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOutForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOutForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
                             Case False
                                 g.FillRectangle(Me.m_brushHighlightBackcolor, New Rectangle(0, 0, Me.m_With, Me.Height))
                                 g.DrawRectangle(Me.m_PenAktiveBorderColor, New Rectangle(0, 0, Me.m_With - 1, Me.Height - 1))
-                                g.DrawString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
+                                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.m_BrushMouseOverForecolor, New RectangleF(0, Me.m_padding, Me.Width, Me.Height - Me.m_padding), sf)
                         End Select
                     End If
                 End If
@@ -606,7 +606,7 @@ Partial Public Class UserSubNavItem
                 Return ""
             End If
         End If
-        Return PVscout.Sprache.Sprache.getText(Me.ItemKey)
+        Return Global.PVscout.Sprache.Sprache.getText(Me.ItemKey)
     End Function
 
 
@@ -730,7 +730,7 @@ Partial Public Class UserSubNavItem
 
         Me.Width = Me.m_With
         ' Höhe berechnen
-        differenz = Me.CreateGraphics().MeasureString(PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.Width - Me.m_OffsetLeft)
+        differenz = Me.CreateGraphics().MeasureString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.Width - Me.m_OffsetLeft)
         ganzeHoehe = differenz.Height
         Me.Height = CInt(Me.m_OffsetTop + Me.m_OffsetTextTop + ganzeHoehe)
     End Sub
