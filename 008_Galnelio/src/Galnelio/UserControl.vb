@@ -170,7 +170,7 @@ Partial Public Class UserControl
             m_ToolTipTextNummer = value
             ' The translated text is fixed when the number is set. setLanguage in this class only
             ' raises LanguageChanged and does not translate the tooltip again.
-            ModPVscout.SetToolTip(Me, Global.PVscout.Sprache.Sprache.getText(value))
+            Global.ModPVscout.SetToolTip(Me, Global.PVscout.Sprache.Sprache.getText(value))
         End Set
     End Property
 

@@ -21,6 +21,48 @@ Namespace Galnelio.Helper
             Return rest.Count = 0
         End Function
 
+        ''' <summary>
+        ''' Sortiert die Zeilen einer ListView nach dem Text einer Spalte, auf- oder absteigend. Stehen
+        ''' in beiden Zeilen Zahlen, wird nach ihrem Wert sortiert.
+        ''' </summary>
+        Public Class ListViewItemComparer
+            Implements IComparer
+
+            Private m_ColumnIndex As Integer
+            Private m_ascending As Boolean
+
+            Public Sub New(ByVal p_ColumnIndex As Integer, ByVal p_ascending As Boolean)
+                m_ColumnIndex = p_ColumnIndex
+                m_ascending = p_ascending
+            End Sub
+
+            Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+                Dim textX As String = getSpaltenText(CType(x, System.Windows.Forms.ListViewItem))
+                Dim textY As String = getSpaltenText(CType(y, System.Windows.Forms.ListViewItem))
+                Dim zahlX, zahlY As Decimal
+                Dim ergebnis As Integer
+
+                If Decimal.TryParse(textX, zahlX) AndAlso Decimal.TryParse(textY, zahlY) Then
+                    ergebnis = Decimal.Compare(zahlX, zahlY)
+                Else
+                    ergebnis = String.Compare(textX, textY, StringComparison.CurrentCultureIgnoreCase)
+                End If
+
+                If m_ascending Then
+                    Return ergebnis
+                End If
+                Return -ergebnis
+            End Function
+
+            Private Function getSpaltenText(ByVal p_Item As System.Windows.Forms.ListViewItem) As String
+                If m_ColumnIndex < p_Item.SubItems.Count Then
+                    Return p_Item.SubItems(m_ColumnIndex).Text
+                End If
+                Return String.Empty
+            End Function
+
+        End Class
+
     End Module
 
 End Namespace

@@ -41,7 +41,7 @@ Partial Public Class Button
             ' border covers the dots.
             g.DrawRectangle(New Pen(Me.BorderColor), o)
 
-            g.DrawString(PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New System.Drawing.SolidBrush(Me.ForeColor), New System.Drawing.RectangleF(0, 0, Me.Width() + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), _stringFormat)
+            g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New System.Drawing.SolidBrush(Me.ForeColor), New System.Drawing.RectangleF(0, 0, Me.Width() + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), _stringFormat)
 
             Me.BackgroundImage = _image
 

@@ -193,7 +193,7 @@ Public Class Button
 
             ' An offset of 1 widens the layout box by one pixel, which moves the centered caption
             ' half a pixel right and down for the pressed look.
-            g.DrawString(PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New System.Drawing.SolidBrush(Me.ForeColor), New System.Drawing.RectangleF(0, 0, Me.Width() + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), _stringFormat)
+            g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New System.Drawing.SolidBrush(Me.ForeColor), New System.Drawing.RectangleF(0, 0, Me.Width() + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), _stringFormat)
 
             Me.BackgroundImage = _image
 

@@ -103,7 +103,7 @@ Namespace Galnelio.Controls
                 ' this property. The previous key and tooltip stay.
                 If Not String.IsNullOrEmpty(value) Then
                     m_ToolTipTextNummer = value
-                    ModPVscout.SetToolTip(Me, PVscout.Sprache.Sprache.getText(value))
+                    Global.ModPVscout.SetToolTip(Me, Global.PVscout.Sprache.Sprache.getText(value))
                 End If
             End Set
         End Property
@@ -141,7 +141,7 @@ Namespace Galnelio.Controls
         ''' follow the current language.
         ''' </summary>
         Public Overrides Sub setLanguage()
-            ModPVscout.SetToolTip(Me, PVscout.Sprache.Sprache.getText(m_ToolTipTextNummer))
+            Global.ModPVscout.SetToolTip(Me, Global.PVscout.Sprache.Sprache.getText(m_ToolTipTextNummer))
             DoPaint()
         End Sub
 
@@ -220,7 +220,7 @@ Namespace Galnelio.Controls
                     ' never drawn. An offset of 1 enlarges the layout rectangle by one pixel, so
                     ' the centred text moves half a pixel. At 140x23 the centre goes from (70,
                     ' 11.5) to (70.5, 12).
-                    gr.DrawString(PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New SolidBrush(Me.ForeColor), New RectangleF(0, 0, Me.Width + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), sf)
+                    gr.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New SolidBrush(Me.ForeColor), New RectangleF(0, 0, Me.Width + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), sf)
                 End If
 
                 Me.BackgroundImage = bmp
@@ -281,7 +281,7 @@ Namespace Galnelio.Controls
                 If Me.DrawPicture Then
                     gr.DrawImage(Me.Picture2Draw, rectFill)
                 Else
-                    gr.DrawString(PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New SolidBrush(Me.ForeColor), New RectangleF(0, 0, Me.Width + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), sf)
+                    gr.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), m_Font, New SolidBrush(Me.ForeColor), New RectangleF(0, 0, Me.Width + m_offsetTopAndLeft, Me.Height + m_offsetTopAndLeft), sf)
                 End If
                 ' The border is drawn last so that neither the gradient nor the picture covers it.
                 ' In the old style the picture is drawn after the border and can cover it.

@@ -8,7 +8,7 @@ Public Class ColumnHeader
 
 #Region "Properties"
     Public Overridable Sub setLanguage() Implements Galnelio.Sprache.IControlMultiLanguage.setLanguage, Language.IControlMultiLanguage.setLanguage
-        Me.Text = PVscout.Sprache.Sprache.getText(Me.TextKey)
+        Me.Text = Global.PVscout.Sprache.Sprache.getText(Me.TextKey)
     End Sub
 
 
@@ -24,7 +24,7 @@ Public Class ColumnHeader
             m_textKey = value
             ' Assigning a key translates the caption at once, so the header is current without a
             ' separate setLanguage call.
-            Me.Text = PVscout.Sprache.Sprache.getText(value)
+            Me.Text = Global.PVscout.Sprache.Sprache.getText(value)
         End Set
     End Property
 
@@ -35,7 +35,7 @@ Public Class ColumnHeader
     ''' </summary>
     Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
         If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Remove(Me)
+            Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
         End If
     End Sub
 #End Region
@@ -46,7 +46,7 @@ Public Class ColumnHeader
         If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
             ' Every instance registers here, and UserControlDisposed removes it again on Disposed,
             ' so these two steps must stay paired.
-            PVscout.Sprache.UiCtrlSprache.Add(Me)
+            Global.PVscout.Sprache.UiCtrlSprache.Add(Me)
         End If
     End Sub
 #End Region

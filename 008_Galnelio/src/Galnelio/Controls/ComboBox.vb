@@ -8,7 +8,7 @@ Public Class ComboBox
         MyBase.BackColor = Style.Color.ComboBox.getComboBoxDefaultBackColor
         If ModStyleVerwaltung.PVscout20Design Then
             MyBase.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
-            MyBase.ForeColor = ModPVscout.c_FirmenEinstellungen.farbeinstellungen.RegKartenDefaultForeColor
+            MyBase.ForeColor = Global.ModPVscout.c_FirmenEinstellungen.farbeinstellungen.RegKartenDefaultForeColor
             MyBase.ForeColor = Color.Black
             MyBase.BackColor = Color.FromArgb(245, 245, 245)
         End If

@@ -14,21 +14,21 @@ Public Class ComboBoxItemLanguage
     ''' The text is looked up on each call, so the shown text follows the current language.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Return PVscout.Sprache.Sprache.getText(m_TextKey)
+        Return Global.PVscout.Sprache.Sprache.getText(m_TextKey)
     End Function
 
     Public Sub Dispose() Implements System.IDisposable.Dispose
         ' This uses the same runtime type test as the constructor, so every registered instance is
         ' removed again.
         If TypeOf Me Is IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Remove(Me)
+            Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
         End If
     End Sub
 
     Public Sub New(ByVal p_TextKey As String)
         m_TextKey = p_TextKey
         If TypeOf Me Is IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Add(Me)
+            Global.PVscout.Sprache.UiCtrlSprache.Add(Me)
         End If
     End Sub
 

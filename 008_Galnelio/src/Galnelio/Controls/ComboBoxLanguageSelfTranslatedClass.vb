@@ -83,8 +83,8 @@ Namespace Galnelio.Controls
 
         If ModStyleVerwaltung.PVscout20Design Then
             MyBase.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
-            MyBase.ForeColor = ModPVscout.c_FirmenEinstellungen.farbeinstellungen.RegKartenDefaultForeColor
-            MyBase.BackColor = ModPVscout.c_FirmenEinstellungen.farbeinstellungen.regKartensubBackColor
+            MyBase.ForeColor = Global.ModPVscout.c_FirmenEinstellungen.farbeinstellungen.RegKartenDefaultForeColor
+            MyBase.BackColor = Global.ModPVscout.c_FirmenEinstellungen.farbeinstellungen.regKartensubBackColor
             ' These later assignments replace the two above, so the colours end as black on grey
             ' 245,245,245.
             MyBase.ForeColor = Color.Black

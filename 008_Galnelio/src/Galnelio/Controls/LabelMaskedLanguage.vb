@@ -130,7 +130,7 @@ Namespace Galnelio.Controls
             tmpstring = String.Empty
 
             ' Schritt 1: Den Value aus dem Text erzeugen
-            Me.Value = Galnelio.Helper.Converter.bfk(Me.Text, Me)
+            Me.Value = Galnelio.Helper.Converter.convertMaskedLabelStringToDecimal(Me.Text, Me)
             CultureString = System.Threading.Thread.CurrentThread.CurrentCulture.ToString()
             ' Culture of the calling thread. Formatting and re-parsing must use the same culture
             ' so the separators match.

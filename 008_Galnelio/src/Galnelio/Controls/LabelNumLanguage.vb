@@ -12,7 +12,7 @@ Public Class LabelNumLanguage
     Public Overridable Sub setLanguage() Implements Sprache.IControlMultiLanguage.setLanguage, Language.IControlMultiLanguage.setLanguage
         ' Empty or Nothing text is skipped, so Value keeps whatever it held before.
         If Not String.IsNullOrEmpty(Me.Text) Then
-            Me.Value = Galnelio.Helper.Converter.bfj(Me.Text, Me)
+            Me.Value = Galnelio.Helper.Converter.convertLabelNumStringToDecimal(Me.Text, Me)
             ' Text is overwritten with the converted number, so after this call the label shows
             ' Value formatted with the current culture, not the original text.
             Me.Text = Me.Value.ToString()
@@ -69,7 +69,7 @@ Public Class LabelNumLanguage
     ''' </summary>
     Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf Me Is Language.IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Remove(Me)
+            Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
         End If
     End Sub
 #End Region

@@ -152,7 +152,7 @@ Namespace Galnelio.Controls
         ''' <param name="p_str"></param>
         ''' <remarks></remarks>
         Public Overridable Shadows Sub setToolTip(ByVal p_str As String)
-            ModPVscout.SetToolTipConfig(Me, p_str)
+            Global.ModPVscout.SetToolTipConfig(Me, p_str)
         End Sub
 
         Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As System.EventArgs)

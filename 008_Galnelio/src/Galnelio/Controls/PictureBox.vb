@@ -27,7 +27,7 @@ Partial Public Class PictureBox
             m_ToolTipTextNummer = value
             ' The tooltip gets the text found for the key at set time, and this class never looks
             ' it up again.
-            ModPVscout.SetToolTip(Me, PVscout.Sprache.Sprache.getText(value))
+            Global.ModPVscout.SetToolTip(Me, Global.PVscout.Sprache.Sprache.getText(value))
         End Set
     End Property
 

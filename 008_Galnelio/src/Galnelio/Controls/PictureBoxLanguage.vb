@@ -9,7 +9,7 @@ Partial Public Class PictureBoxLanguage
     ''' language.
     ''' </summary>
     Public Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
-        Me.setToolTip(PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
+        Me.setToolTip(Global.PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
     End Sub
 
     Public Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
@@ -35,7 +35,7 @@ Partial Public Class PictureBoxLanguage
         Set(ByVal value As String)
             ' Unlike the inherited setter, a null or empty key is stored and still looked up.
             m_ToolTipTextNummer = value
-            Me.setToolTip(PVscout.Sprache.Sprache.getText(value))
+            Me.setToolTip(Global.PVscout.Sprache.Sprache.getText(value))
         End Set
     End Property
 
@@ -43,7 +43,7 @@ Partial Public Class PictureBoxLanguage
     ''' Overridable, so subclasses can change how each tooltip set through this class is applied.
     ''' </summary>
     Public Overridable Overloads Sub setToolTip(ByVal p_str As String)
-        ModPVscout.SetToolTipConfig(Me, p_str)
+        Global.ModPVscout.SetToolTipConfig(Me, p_str)
     End Sub
 
     ''' <summary>
@@ -51,7 +51,7 @@ Partial Public Class PictureBoxLanguage
     ''' </summary>
     Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
+            Global.PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
         End If
     End Sub
 

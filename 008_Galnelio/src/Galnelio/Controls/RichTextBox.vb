@@ -1,6 +1,6 @@
 Imports Galnelio.Language
-Imports Galnelio.Style.Color.RitchTextBox
-Imports Galnelio.Style.Font.Allgemein
+Imports Style.Color.RitchTextBox
+Imports Style.Font.Allgemein
 
 Namespace Galnelio.Controls
 ''' <summary>

@@ -213,7 +213,7 @@ Namespace Galnelio.Controls
                 If Me.txtValue IsNot Nothing Then
                     Return Me.txtValue.Maske
                 End If
-                Return TextID.Kennung.Keiner
+                Return Globals.Enums.Maske.Text
             End Get
             Set(value As Globals.Enums.Maske)
                 Me.txtValue.Maske = value
@@ -672,7 +672,7 @@ Namespace Galnelio.Controls
                     m_Error = False
                     ' A valid entry removes only the status message this check set for this
                     ' control. It also restores the default back colour.
-                    StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_EMAIL_STD))
+                    StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_EMAIL_STD.Channel))
                     Me.setBackColorTextbox(Style.Color.Textbox.getTextBoxDefaultBackColor())
                 End If
             End If
@@ -684,7 +684,7 @@ Namespace Galnelio.Controls
                     Me.setBackColorTextbox(Style.Color.Textbox.getTextBoxErrorBackColor())
                 Else
                     m_Error = False
-                    StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_KOMMUNIKATIONSNUMMER_STD))
+                    StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_KOMMUNIKATIONSNUMMER_STD.Channel))
                     Me.setBackColorTextbox(Style.Color.Textbox.getTextBoxDefaultBackColor())
                 End If
             End If

@@ -85,7 +85,7 @@ Namespace Galnelio.Controls
 
 			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
 				' Registration is undone in UserControlDisposed, and the two must stay paired.
-				PVscout.Sprache.UiCtrlSprache.Add(Me)
+				Global.PVscout.Sprache.UiCtrlSprache.Add(Me)
 			End If
 
 		End Sub
@@ -412,7 +412,7 @@ Namespace Galnelio.Controls
 
 		Private Sub UserControlDisposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
 			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
-				PVscout.Sprache.UiCtrlSprache.Remove(Me)
+				Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
 			End If
 		End Sub
 

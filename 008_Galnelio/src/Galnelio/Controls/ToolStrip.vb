@@ -50,7 +50,7 @@ Namespace Galnelio.Controls
 			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
 				' Registration lets the language service reach this strip; the Disposed handler
 				' removes it again.
-				PVscout.Sprache.UiCtrlSprache.Add(Me)
+				Global.PVscout.Sprache.UiCtrlSprache.Add(Me)
 			End If
 		End Sub
 
@@ -65,7 +65,7 @@ Namespace Galnelio.Controls
 
 
 		Private Sub UserControlDisposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
-			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then PVscout.Sprache.UiCtrlSprache.Remove(Me)
+			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
 		End Sub
 	End Class
 End Namespace

@@ -38,7 +38,7 @@ Namespace Galnelio.Controls
 
 			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
 				' Removed from the language service again in UserControlDisposed.
-				PVscout.Sprache.UiCtrlSprache.Add(Me)
+				Global.PVscout.Sprache.UiCtrlSprache.Add(Me)
 			End If
 		End Sub
 
@@ -53,7 +53,7 @@ Namespace Galnelio.Controls
 
 
 		Private Sub UserControlDisposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
-			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then PVscout.Sprache.UiCtrlSprache.Remove(Me)
+			If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then Global.PVscout.Sprache.UiCtrlSprache.Remove(Me)
 		End Sub
 	End Class
 End Namespace

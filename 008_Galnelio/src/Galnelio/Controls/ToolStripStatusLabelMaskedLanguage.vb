@@ -26,7 +26,7 @@ Public Class ToolStripStatusLabelMaskedLanguage
         End If
         ' doMask runs after the status refresh so the label is reformatted with the current
         ' culture.
-        CType(Global.ModPVscout.g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+        CType(Global.ModPVscout.g_dlgMain, Global.FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
         doMask()
     End Sub
 
@@ -145,7 +145,7 @@ Public Class ToolStripStatusLabelMaskedLanguage
         ' Text assignments return at once.
         m_lookDoMask = True
         maskedText = String.Empty
-        Me.Value = Galnelio.Helper.Converter.ToDecimal(Me.Text, Me)
+        Me.Value = Galnelio.Helper.Converter.convertToolStripStringToDecimal(Me.Text, Me)
 
         ' die culture holen
         culture = Threading.Thread.CurrentThread.CurrentCulture.ToString

@@ -167,7 +167,7 @@ Public Class UnitConverterContextMenuStrip
                     If l_currentUnit IsNot Nothing Then
                         l_btn.Checked = Unit.Equals(l_currentUnit, p_Unit)
                     Else
-                        If (ModPVscout.g_SettingsApplication.Einheitensystem = CType(l_btn.Tag, Einheitensystem)) Then
+                        If (Global.ModPVscout.g_SettingsApplication.Einheitensystem = CType(l_btn.Tag, Einheitensystem)) Then
                             l_btn.Checked = True
                         Else
                             l_btn.Checked = False

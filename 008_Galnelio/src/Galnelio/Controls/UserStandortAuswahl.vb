@@ -364,7 +364,7 @@ Partial Public Class UserStandortAuswahl
         Dim ortGeaendert As Boolean = True
         ' Choosing the project's current town again counts as no change, so restoring a saved
         ' location does not prompt.
-        If CType(comboOrt.SelectedItem, ComboBoxItemListe).ID = ModPVscout.g_projekt.Standort.ID Then
+        If CType(comboOrt.SelectedItem, ComboBoxItemListe).ID = Global.ModPVscout.g_projekt.Standort.ID Then
             ortGeaendert = False
         End If
 
@@ -373,15 +373,15 @@ Partial Public Class UserStandortAuswahl
         RaiseEvent OrtChanged(Me, CType(comboOrt.SelectedItem, ComboBoxItemListe).ID, comboLand.SelectedItem.ID, AddressOf fillLieferanten)
 
         If ortGeaendert Then
-            If ModPVscout.g_projekt IsNot Nothing Then
-                If ModPVscout.g_projekt.Kombination IsNot Nothing Then
-                    If ModPVscout.g_projekt.KombinationListe IsNot Nothing Then
+            If Global.ModPVscout.g_projekt IsNot Nothing Then
+                If Global.ModPVscout.g_projekt.Kombination IsNot Nothing Then
+                    If Global.ModPVscout.g_projekt.KombinationListe IsNot Nothing Then
                         ' The prompt appears only when the project already has at least one
                         ' combination. Answering No keeps the combinations, but the town change
                         ' stands.
-                        If ModPVscout.g_projekt.Kombination.getKombinationen().Count > 0 Then
-                            If ModPVscout.g_projekt.Kombination.getKombination(0) IsNot Nothing Then
-                                If MsgBox(PVscout.Sprache.Sprache.getText("SimulationsOptionenLoeschen"), MsgBoxStyle.YesNo Or MsgBoxStyle.Information, PVscout.Sprache.Sprache.getText("Warnung")) = MsgBoxResult.Yes Then
+                        If Global.ModPVscout.g_projekt.Kombination.getKombinationen().Count > 0 Then
+                            If Global.ModPVscout.g_projekt.Kombination.getKombination(0) IsNot Nothing Then
+                                If MsgBox(Global.PVscout.Sprache.Sprache.getText("SimulationsOptionenLoeschen"), MsgBoxStyle.YesNo Or MsgBoxStyle.Information, Global.PVscout.Sprache.Sprache.getText("Warnung")) = MsgBoxResult.Yes Then
                                     resetAktuelleKombination()
                                 End If
                             End If
@@ -481,7 +481,7 @@ Partial Public Class UserStandortAuswahl
                 ' the project has no supplier, or its supplier is not in the box.
                 If comboLieferant.Items.Count = 0 OrElse p_standort.Lieferant Is Nothing OrElse Not comboLieferant.Items.Contains(p_standort.Lieferant) Then
                     DonotRaiseLieferantChanged = True
-                    fillLieferanten(ModPVscout.getLieferantenVonEinerKonplettenID(p_standort.ID))
+                    fillLieferanten(Global.ModPVscout.getLieferantenVonEinerKonplettenID(p_standort.ID))
                     DonotRaiseLieferantChanged = False
                 End If
                 If comboLieferant.Items.Count = 0 Then

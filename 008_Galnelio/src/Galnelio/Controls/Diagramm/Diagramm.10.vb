@@ -7,7 +7,7 @@ Imports System.Reflection
 Namespace Galnelio.Controls.Diagramm
 
     Partial Public Class Diagramm
-        Inherits UserControl
+        Inherits System.Windows.Forms.UserControl
 
 #Region " Fields "
 #End Region

@@ -14,7 +14,7 @@ Imports System.Drawing.Drawing2D
 Namespace Galnelio.Controls.Diagramm
 
     Partial Public Class Diagramm
-        Inherits UserControl
+        Inherits System.Windows.Forms.UserControl
         Implements Galnelio.Language.IControlMultiLanguage
 
 #Region "Functions"

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports Galnelio.Language
 Namespace Galnelio.Controls.Diagramm
 Partial Public Class Diagramm
-    Inherits UserControl
+    Inherits System.Windows.Forms.UserControl
     Implements IControlMultiLanguage
     ''' <summary>
     ''' Layout problems the chart can report; OK is the no-problem value, and each member carries

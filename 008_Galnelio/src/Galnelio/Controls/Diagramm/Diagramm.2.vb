@@ -5,7 +5,7 @@ Imports System.Drawing.Drawing2D
 
 Namespace Galnelio.Controls.Diagramm
 Partial Public Class Diagramm
-    Inherits UserControl
+    Inherits System.Windows.Forms.UserControl
 
 #Region " Properties "
 

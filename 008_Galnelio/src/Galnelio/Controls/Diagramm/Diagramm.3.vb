@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Namespace Galnelio.Controls.Diagramm
     Partial Public Class Diagramm
-        Inherits UserControl
+        Inherits System.Windows.Forms.UserControl
         Implements Language.IControlMultiLanguage
 
 

@@ -4,7 +4,7 @@ Imports Galnelio.Controls.Diagramm
 
 Namespace Galnelio.Controls.Diagramm
     Partial Public Class Diagramm
-        Inherits UserControl
+        Inherits System.Windows.Forms.UserControl
         Implements Language.IControlMultiLanguage
 
 #Region "Felder"

@@ -48,10 +48,10 @@ Public Class UserControl
                     ' Text before "%" is the translation key, and the key without "%" is the image
                     ' key. For example, "ab%12" reads text "ab" and image "ab12".
                     If p_Key.IndexOf("%") <> -1 Then
-                        desc = PVscout.Sprache.Sprache.getText(p_Key.Substring(0, p_Key.IndexOf("%")))
+                        desc = Global.PVscout.Sprache.Sprache.getText(p_Key.Substring(0, p_Key.IndexOf("%")))
                         p_Key = p_Key.Replace("%", "")
                     Else
-                        desc = PVscout.Sprache.Sprache.getText(p_Key)
+                        desc = Global.PVscout.Sprache.Sprache.getText(p_Key)
                     End If
                 Else
                     desc = p_Key

@@ -8,7 +8,7 @@ Public Class RadioButtonLanguage
     Public Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
         ' The caption follows the stored key, so a language change looks the same key up in the
         ' new language.
-        Me.Text = PVscout.Sprache.Sprache.getText(Me.TextKey)
+        Me.Text = Global.PVscout.Sprache.Sprache.getText(Me.TextKey)
     End Sub
 
     Public Shadows Property TextKey() As String Implements Galnelio.Language.IControl.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey
@@ -18,7 +18,7 @@ Public Class RadioButtonLanguage
         Set(ByVal value As String)
             m_textKey = value
             ' The caption is written at once, so it shows before the first language change.
-            MyBase.Text = PVscout.Sprache.Sprache.getText(value)
+            MyBase.Text = Global.PVscout.Sprache.Sprache.getText(value)
         End Set
     End Property
     Private m_textKey As String
@@ -70,7 +70,7 @@ Public Class RadioButtonLanguage
     ''' <param name="e">EventArgs</param>
     Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
-            PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
+            Global.PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
         End If
     End Sub
 End Class

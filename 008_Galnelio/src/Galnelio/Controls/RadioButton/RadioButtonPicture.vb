@@ -278,7 +278,7 @@ Namespace Galnelio.Controls.RadioButton
     End Sub
 
     Private Sub PictureRadioButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.setToolTip(PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
+        Me.setToolTip(Global.PVscout.Sprache.Sprache.getText(Me.ToolTipTextNummer))
         If Me.Enabled = False Then Exit Sub
 
         ' OnClick fires before the checked state is looked at, even for an already checked button.
@@ -381,7 +381,7 @@ Namespace Galnelio.Controls.RadioButton
     Public Overrides Sub setToolTip(ByVal p_str As String)
         ' The tooltip goes on the inner picture box because that box covers the control and gets
         ' the mouse.
-        ModPVscout.SetToolTipConfig(Me.tmpPictureBox, p_str)
+        Global.ModPVscout.SetToolTipConfig(Me.tmpPictureBox, p_str)
     End Sub
     Private Sub RadioButtonPicture_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' A checked button keeps its active frame while hovered.

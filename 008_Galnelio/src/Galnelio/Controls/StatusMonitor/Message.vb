@@ -699,7 +699,7 @@ Partial Public Class Message
 
         ' This is the binding that every message's text depends on. It must stay the last step,
         ' after the instances are created.
-        funcGetText = New delegateGetText(AddressOf PVscout.Sprache.Sprache.getText)
+        funcGetText = New delegateGetText(AddressOf Global.PVscout.Sprache.Sprache.getText)
 
     End Sub
 
@@ -933,28 +933,29 @@ Partial Public Class Message
     End Sub
 
     ''' <summary>
-    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit und Link.
+    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit und Kanal (die Nummer, unter der die
+    ''' Prüfung ihre Meldung wieder zurücksetzt, z.B. resetStatusMonitorSub(Me, CStr(100))).
     ''' </summary>
-    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String)
+    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Channel As String)
         Me.New()
         m_TextKey = p_TextKey
         m_Multilingual = p_Multilingual
-        m_Link = p_Link
-    End Sub
-
-    ''' <summary>
-    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit, Link und Kanal.
-    ''' </summary>
-    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String, ByVal p_Channel As String)
-        Me.New(p_TextKey, p_Multilingual, p_Link)
         m_Channel = p_Channel
     End Sub
 
     ''' <summary>
-    ''' Nachricht mit Textschlüssel, Wert, Einheit, Sprachabhängigkeit und Link.
+    ''' Nachricht mit Textschlüssel, Sprachabhängigkeit, Kanal und Link.
     ''' </summary>
-    Public Sub New(ByVal p_TextKey As String, ByVal p_TextValue As String, ByVal p_TextUnit As String, ByVal p_Multilingual As Boolean, ByVal p_Link As String)
-        Me.New(p_TextKey, p_Multilingual, p_Link)
+    Public Sub New(ByVal p_TextKey As String, ByVal p_Multilingual As Boolean, ByVal p_Channel As String, ByVal p_Link As String)
+        Me.New(p_TextKey, p_Multilingual, p_Channel)
+        m_Link = p_Link
+    End Sub
+
+    ''' <summary>
+    ''' Nachricht mit Textschlüssel, Wert, Einheit, Sprachabhängigkeit und Kanal.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_TextValue As String, ByVal p_TextUnit As String, ByVal p_Multilingual As Boolean, ByVal p_Channel As String)
+        Me.New(p_TextKey, p_Multilingual, p_Channel)
         m_TextValue = p_TextValue
         m_TextUnit = p_TextUnit
     End Sub
