@@ -181,6 +181,15 @@ Partial Public Class Projekt
             m_WirtProjekt = value
         End Set
     End Property
+    ''' <summary>die Wirtschaftlichkeitsdaten des Projekts (dasselbe Objekt wie WirtProjekt)</summary>
+    Public Property Wirtschaftlichkeit() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Get
+            Return m_WirtProjekt
+        End Get
+        Set(ByVal value As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
+            m_WirtProjekt = value
+        End Set
+    End Property
     Public Property Investitionssumme() As Double
         Get
             Return m_Investitionssumme

@@ -7,7 +7,7 @@ Imports System.IO
 Imports Galnelio.Artikel
 Imports Galnelio.Typ
 
-Namespace Global.Galnelio
+Namespace Global
 Partial Public Module ModPVscout
 
 #Region "Import"

@@ -12,7 +12,7 @@ Imports Galnelio
 
 #End Region
 
-Namespace Galnelio
+Namespace Global
 Partial Public Class Projekt
     Implements IXmlSerializable
 

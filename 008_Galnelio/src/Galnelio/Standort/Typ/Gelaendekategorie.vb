@@ -634,7 +634,7 @@ Namespace Galnelio.Standort.Typ
 
             ' ToString and getLongDescription call this delegate without a Nothing check, so they
             ' throw if it is set to Nothing. Any replacement applies to every instance at once.
-            funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+            funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
         End Sub
     End Class
 End Namespace

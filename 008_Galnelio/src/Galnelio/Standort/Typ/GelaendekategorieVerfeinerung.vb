@@ -330,7 +330,7 @@ Namespace Galnelio.Standort.Typ
         ''' This field is shared and writable. Reassigning it changes the text that ToString and
         ''' getLongDescription return for every instance.
         ''' </summary>
-        Public Shared funcGetText As delegateGetText = AddressOf PVscout.Sprache.Sprache.getText
+        Public Shared funcGetText As delegateGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
 
         Public Delegate Function delegateGetText(p_key As String) As String
 

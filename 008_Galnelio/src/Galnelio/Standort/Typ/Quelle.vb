@@ -29,7 +29,7 @@ Partial Public Class Quelle
     ''' <summary>
     ''' Public and Shared, so it can be reassigned. ToString uses whatever it holds at call time.
     ''' </summary>
-    Public Shared funcGetText As delegateGetText = AddressOf PVscout.Sprache.Sprache.getText
+    Public Shared funcGetText As delegateGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
 
 #End Region
 

@@ -223,7 +223,7 @@ Partial Public Class Schneelastzone
         SLZ_SK_5 = New Schneelastzone("SLZ_SK_Zone_5", 5)
         ' This is assigned after all zones exist. ToString calls this delegate on every use, so
         ' replacing or clearing the public field changes or breaks every zone's display text.
-        funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+        funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
     End Sub
 
 #Region "getterFunktionen"

@@ -29,7 +29,7 @@ Namespace Galnelio.Standort.Typ
             ' ToString and getLongDescription both call this shared delegate, so it must be set
             ' before any entry is displayed; replacing it changes the text of every instance at
             ' once.
-            funcGetText = New SchneelastzoneVerfeinerung.delegateGetText(AddressOf PVscout.Sprache.Sprache.getText)
+            funcGetText = New SchneelastzoneVerfeinerung.delegateGetText(AddressOf Global.PVscout.Sprache.Sprache.getText)
         End Sub
 
         ''' <summary>

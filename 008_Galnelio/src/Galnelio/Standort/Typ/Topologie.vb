@@ -46,7 +46,7 @@ Partial Public Class Topologie
 
         ' ToString and getLongDescription both call this delegate. If funcGetText is set to
         ' Nothing later, both of them throw.
-        funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+        funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
     End Sub
 #End Region
 

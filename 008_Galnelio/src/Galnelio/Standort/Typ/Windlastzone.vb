@@ -92,7 +92,7 @@ Namespace Galnelio.Standort.Typ
         ''' ToString resolves every zone name through this delegate, so assigning another function
         ''' changes the names shown everywhere.
         ''' </summary>
-        Public Shared funcGetText As delegateGetText = AddressOf PVscout.Sprache.Sprache.getText
+        Public Shared funcGetText As delegateGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
 
         ''' <summary>
         ''' Returns the German list only, whatever country is being planned.
