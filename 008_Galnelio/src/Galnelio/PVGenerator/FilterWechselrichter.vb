@@ -1183,7 +1183,7 @@ Public Class FilterWechselrichter
                 ' Devices without approval data pass; only devices whose data does not approve the
                 ' country are dropped.
                 If WRdom.Laenderfreigabe Is Nothing OrElse WRdom.Laenderfreigabe.istLandFreigegeben(Me.m_LandLaenderfreigabe) Then
-                    addWechselrichterFromFilter(WRHash, CType(WRdom, PVscout.Artikel.Wechselrichter))
+                    addWechselrichterFromFilter(WRHash, CType(WRdom, Global.PVscout.Artikel.Wechselrichter))
                 End If
             Next
             hashTableToListOfWechselrichter(WRHash, checkList)
@@ -1197,7 +1197,7 @@ Public Class FilterWechselrichter
             If (Me.m_DCOptimizerTyp = Typ.SolarEdgeDCOptimizertyp.OP OrElse Me.m_DCOptimizerTyp = Typ.SolarEdgeDCOptimizertyp.OPA OrElse Me.m_DCOptimizerTyp = Typ.SolarEdgeDCOptimizertyp.P) Then
                 For Each wrDom As Artikel.Wechselrichter In checkList
                     If wrDom.HerstellerID = "27" OrElse wrDom.Hersteller.ToUpper.IndexOf(Encoding.CodePages.ansi8859_1.getstring(449180)) <> -1 Then
-                        addWechselrichterFromFilter(WRHash, CType(wrDom, PVscout.Artikel.Wechselrichter))
+                        addWechselrichterFromFilter(WRHash, CType(wrDom, Global.PVscout.Artikel.Wechselrichter))
                     End If
                 Next
                 hashTableToListOfWechselrichter(WRHash, checkList)
@@ -1350,12 +1350,12 @@ Public Class FilterWechselrichter
                     ' Compares translated texts, not technology values: the chosen key and each
                     ' device's TextKey both go through Sprache.getText, so a device passes when
                     ' both give the same text in the current language.
-                    temp = PVscout.Sprache.Sprache.getText(Encoding.CodePages.ansi8859_1.getstring(449198))
+                    temp = Global.PVscout.Sprache.Sprache.getText(Encoding.CodePages.ansi8859_1.getstring(449198))
                 Else
-                    temp = PVscout.Sprache.Sprache.getText(Encoding.CodePages.ansi8859_1.getstring(183420))
+                    temp = Global.PVscout.Sprache.Sprache.getText(Encoding.CodePages.ansi8859_1.getstring(183420))
                 End If
                 For Each WRdomPro As Wechselrichter In reduzierteListe
-                    If PVscout.Sprache.Sprache.getText(WRdomPro.WechselrichterTechnologie.TextKey) = temp Then
+                    If Global.PVscout.Sprache.Sprache.getText(WRdomPro.WechselrichterTechnologie.TextKey) = temp Then
                         reduziert_Trafo.Add(WRdomPro)
 
                     End If
@@ -1440,7 +1440,7 @@ Public Class FilterWechselrichter
             ' Same country rule as in WechselrichterVorsortieren: devices without approval data
             ' pass.
             If Not Me.m_LandLaenderfreigabe Is Nothing Then
-                For Each WRdomPro As PVscout.Artikel.Wechselrichter In reduzierteListe
+                For Each WRdomPro As Global.PVscout.Artikel.Wechselrichter In reduzierteListe
                     If WRdomPro.Laenderfreigabe Is Nothing OrElse WRdomPro.Laenderfreigabe.istLandFreigegeben(Me.m_LandLaenderfreigabe) Then
                         reduziert_Laenderfreigabe.Add(WRdomPro)
 

@@ -21,7 +21,7 @@ Imports Galnelio.Wirtschaftlichkeit
 
 #End Region
 
-Namespace Galnelio.Wechselrichter
+Namespace Global
 Partial Public Class FrmWechselrichter
     Inherits FrmDatabase
 

@@ -184,14 +184,14 @@ Module ImExportProjektdaten
 
                 Dim DHInfo As DacheigenschaftenInfoEx
                 Dim Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung
-                Dim DatenDach As PVscout.Dachzeichnung.DatenDachzeichnung
+                Dim DatenDach As Global.PVscout.Dachzeichnung.DatenDachzeichnung
                 For i As Integer = 0 To Daecher.Count - 1
 
                     DHInfo = New DacheigenschaftenInfoEx
                     Dach = Daecher(i)
                     ' Height, edge dimensions, lightning protection and incidence angle exist only
                     ' on DatenDachzeichnung and are read from this cast.
-                    DatenDach = TryCast(Daecher(i), PVscout.Dachzeichnung.DatenDachzeichnung)
+                    DatenDach = TryCast(Daecher(i), Global.PVscout.Dachzeichnung.DatenDachzeichnung)
 
                     DHInfo.DachID = CStr(Dach.ID)
                     DHInfo.AnzahlPVModule = CStr(Dach.getAnzahlModule())
@@ -442,30 +442,30 @@ Module ImExportProjektdaten
     ''' matches, the function ends without a Return and yields the enum's default value.
     ''' </summary>
     Private Function getERPGestellsystemtyp(ByVal iGestellsystem) As Gestellsystemtyp
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo Then Return Gestellsystemtyp.GALNELIO_AUFSTAENDERUNG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem Then Return Gestellsystemtyp.RALLATIX_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.RALLATIX_ZWEILAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlegeSystem Then Return Gestellsystemtyp.RALLATIX_ZWEILAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid Then Return Gestellsystemtyp.CALNOVIA_ALUGRID
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100 Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_100
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_100_PLUS
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_PLUS
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.Aufstaenderung Then Return Gestellsystemtyp.CALNOVIA_AUFSTAENDERUNG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then Return Gestellsystemtyp.CALNOVIA_FIXZ
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig Then Return Gestellsystemtyp.CALNOVIA_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.SingleFix Then Return Gestellsystemtyp.CALNOVIA_SINGLEFIX
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem Then Return Gestellsystemtyp.CALNOVIA_ZWEILAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then Return Gestellsystemtyp.WELVOTIA_GARLEREN
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Lanvotra.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Lanvotra.PlanKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.Lanvotra.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.LANNELIA.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.MiveTro.Aufstaenderung Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.MiveTro.AufstaenderungOstWest Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.MiveTro.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
-        If TypeOf iGestellsystem Is PVscout.Gestellsystem.MiveTro.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.EinlagigMelvaTo Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.AufstaenderungMelvaTo Then Return Gestellsystemtyp.GALNELIO_AUFSTAENDERUNG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem Then Return Gestellsystemtyp.RALLATIX_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.RALLATIX_ZWEILAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.RALLATIX.EinlegeSystem Then Return Gestellsystemtyp.RALLATIX_ZWEILAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.AluGrid Then Return Gestellsystemtyp.CALNOVIA_ALUGRID
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.AluGrid100 Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_100
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_100_PLUS
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.AluGridPlus Then Return Gestellsystemtyp.CALNOVIA_ALUGRID_PLUS
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.Aufstaenderung Then Return Gestellsystemtyp.CALNOVIA_AUFSTAENDERUNG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.FixZ Then Return Gestellsystemtyp.CALNOVIA_FIXZ
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig Then Return Gestellsystemtyp.CALNOVIA_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.SingleFix Then Return Gestellsystemtyp.CALNOVIA_SINGLEFIX
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem Then Return Gestellsystemtyp.CALNOVIA_ZWEILAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Welvotia.Garleren Then Return Gestellsystemtyp.WELVOTIA_GARLEREN
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Lanvotra.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Lanvotra.PlanKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.Lanvotra.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.LANNELIA.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.MiveTro.Aufstaenderung Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.MiveTro.AufstaenderungOstWest Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.MiveTro.EinlagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
+        If TypeOf iGestellsystem Is Global.PVscout.Gestellsystem.MiveTro.ZweilagigesKlemmsystem Then Return Gestellsystemtyp.GALNELIO_EINLAGIG
 
     End Function
 
