@@ -339,6 +339,42 @@ Partial Public Class Anwenderdaten
     End Sub
 #End Region
 
+#Region "Konstruktoren"
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Die Felder des Dialogs Nutzerdaten in der Folge, in der ModPVscout sie übergibt; Angaben,
+    ''' für die Anwenderdaten kein Feld hat (Rechtsform, Kreis, Geschäftsführer, die Landesadresse,
+    ''' Kopf-/Fußzeile und Größen), werden nicht gehalten.
+    ''' </summary>
+    Public Sub New(ByVal p_Anwendername As String, ByVal p_Unternehmen As String, ByVal p_Abteilung As String, ByVal p_Rechtsform As String, _
+                   ByVal p_Strasse As String, ByVal p_Postleitzahl As String, ByVal p_Ort As String, ByVal p_Kreis As String, _
+                   ByVal p_Email As String, ByVal p_Telefon As String, ByVal p_Fax As String, ByVal p_Internet As String, _
+                   ByVal p_UStID As String, ByVal p_BIC As String, ByVal p_IBAN As String, ByVal p_Geschaeftsfuehrer As String, _
+                   ByVal p_NameDerBank As String, ByVal p_Logo As Bitmap, ByVal p_BLZ As String, ByVal p_Kontonummer As String, _
+                   ByVal p_Landstrasse As String, ByVal p_Landpostleitzahl As String, ByVal p_Landort As String, ByVal p_Land As String, _
+                   ByVal p_Druckposition As enumAnwenderdatenDruckposition, ByVal p_Angebotstext As String, _
+                   ByVal p_Kopfzeile As Object, ByVal p_Kopflogogroesse As Object, ByVal p_Textformgroesse As Object, _
+                   ByVal p_Fusszeile As Object, ByVal p_Fusslogogroesse As Object, ByVal p_Dachplan1_Skalierung As Object)
+        MyBase.New(Nothing, Nothing, Nothing, p_Unternehmen, p_Abteilung, p_Strasse, p_Postleitzahl, Nothing, p_Ort, p_Land, _
+                   p_Telefon, p_Fax, Nothing, p_Email)
+        Me.Ansprechpartner = p_Anwendername
+        Me.Internet = p_Internet
+        Me.UStID = p_UStID
+        Me.BIC = p_BIC
+        Me.IBAN = p_IBAN
+        Me.NameDerBank = p_NameDerBank
+        Me.Logo = p_Logo
+        Me.BLZ = p_BLZ
+        Me.Kontonummer = p_Kontonummer
+        Me.Druckposition = p_Druckposition
+        Me.Angebotstext = p_Angebotstext
+    End Sub
+
+#End Region
+
 #Region "isNullOrEmpty"
 
     ''' <summary>
