@@ -4,7 +4,7 @@ Imports Galnelio.Lastberechnung
 Imports Galnelio.Typ
 Imports Galnelio.Wirtschaftlichkeit
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
 #Region "Globale Variablen"

@@ -6,12 +6,11 @@ Imports Galnelio.Artikel
 Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.PVGenerator
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
   'Galnelio Applikation
 
-  Public Const c_AnzahlDatenbanken As Int32 = 13
 
   Public Sub initModulTypen(ByVal p_comboModulTypen As Galnelio.Controls.ComboBox,
                             ByVal hersteller As String,
@@ -97,10 +96,10 @@ Partial Public Module ModPVscout
 
     p_combo.Items.Clear()
 
-    Dim l_gefiltertWR As List(Of Artikel.Wechselrichter) = getWechselrichterDatabase()
+    Dim l_gefiltertWR As List(Of PVscout.Artikel.Wechselrichter) = getWechselrichterDatabase()
 
     ' Lists every manufacturer regardless of Verfuegbar, in order of first appearance.
-    For Each wr As Artikel.Wechselrichter In l_gefiltertWR.ToArray()
+    For Each wr As PVscout.Artikel.Wechselrichter In l_gefiltertWR.ToArray()
 
       If wr Is Nothing Then Continue For
 
@@ -123,10 +122,10 @@ Partial Public Module ModPVscout
 
     p_Listview.Items.Clear()
 
-    Dim dictionaryHersteller As New SortedDictionary(Of String, Artikel.Wechselrichter)
-    Dim arrWR() As Artikel.Wechselrichter = getWechselrichterDatabase().ToArray()
+    Dim dictionaryHersteller As New SortedDictionary(Of String, PVscout.Artikel.Wechselrichter)
+    Dim arrWR() As PVscout.Artikel.Wechselrichter = getWechselrichterDatabase().ToArray()
 
-    For Each wr As Artikel.Wechselrichter In arrWR
+    For Each wr As PVscout.Artikel.Wechselrichter In arrWR
 
       'MOS-1695
       'wegen "unsauberen" Daten kann es schon zu doppelten kommen
@@ -143,7 +142,7 @@ Partial Public Module ModPVscout
     Dim listItemHersteller As ListViewItem
 
     'gemäß Sortierung in Listview schreiben
-    For Each hersteller As KeyValuePair(Of String, Artikel.Wechselrichter) In dictionaryHersteller
+    For Each hersteller As KeyValuePair(Of String, PVscout.Artikel.Wechselrichter) In dictionaryHersteller
 
       listItemHersteller = New ListViewItem(hersteller.Key)
       listItemHersteller.Tag = hersteller.Value
@@ -163,7 +162,7 @@ Partial Public Module ModPVscout
 
     End If
 
-    Dim arrWR() As Artikel.Wechselrichter = getWechselrichterDatabase().ToArray()
+    Dim arrWR() As PVscout.Artikel.Wechselrichter = getWechselrichterDatabase().ToArray()
 
     If arrWR Is Nothing Then Return
 
@@ -171,7 +170,7 @@ Partial Public Module ModPVscout
     ' Unlike the overload with an array, this list is alphabetical.
     p_combo.Sorted = True
 
-    For Each wr As Artikel.Wechselrichter In arrWR
+    For Each wr As PVscout.Artikel.Wechselrichter In arrWR
 
       'Filtern wenn Hersteller schon einmal eingefügt wurde
       If p_combo.Items.IndexOf(wr.Hersteller) <> -1 Then Continue For
@@ -191,13 +190,13 @@ Partial Public Module ModPVscout
   End Sub
 
   Public Sub initWechselrichterHersteller(ByVal p_combo As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass,
-                                          ByVal p_arrWR() As Artikel.Wechselrichter)
+                                          ByVal p_arrWR() As PVscout.Artikel.Wechselrichter)
 
     If p_arrWR IsNot Nothing Then
 
       p_combo.Items.Clear()
 
-      For Each wr As Artikel.Wechselrichter In p_arrWR
+      For Each wr As PVscout.Artikel.Wechselrichter In p_arrWR
 
         If p_combo.Items.IndexOf(wr.Hersteller) <> -1 Then Continue For
 
@@ -219,7 +218,7 @@ Partial Public Module ModPVscout
 
   Public Sub initWechselrichterTypen(ByVal p_combo As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass,
                                      ByVal hersteller As String,
-                                     ByVal p_arrWR() As Artikel.Wechselrichter,
+                                     ByVal p_arrWR() As PVscout.Artikel.Wechselrichter,
                                      ByVal p_SelectDefault As Boolean)
 
     If p_arrWR IsNot Nothing Then
@@ -228,7 +227,7 @@ Partial Public Module ModPVscout
 
       Dim listTypen As New List(Of String)
 
-      For Each wr As Artikel.Wechselrichter In p_arrWR
+      For Each wr As PVscout.Artikel.Wechselrichter In p_arrWR
 
         If String.Compare(hersteller, wr.Hersteller, False) = 0 And p_combo.Items.IndexOf(wr.Typ) = -1 Then
 
@@ -268,7 +267,7 @@ Partial Public Module ModPVscout
                                           ByVal func As Object)
 
     'Übergebende Wechselrichter verkümmern
-    CType(func, Action(Of Artikel.Wechselrichter())).Invoke(
+    CType(func, Action(Of PVscout.Artikel.Wechselrichter())).Invoke(
       CType(p_filter, FilterWechselrichter).WechselrichterVorsortieren(
       getWechselrichterDatabase(), CType(p_name, String)).ToArray())
 
@@ -282,7 +281,7 @@ Partial Public Module ModPVscout
 
     If g_Projekt Is Nothing Then Return
     If g_Projekt.Gestell Is Nothing Then Return
-    If Not TypeOf g_Projekt.Gestell Is Gestellsystem.Zenlalio.BasisGestellZenlalio Then Return
+    If Not TypeOf g_Projekt.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then Return
 
     If g_SettingsApplication.Wartungsgang IsNot Nothing AndAlso
        g_SettingsApplication.Wartungsgang.Aktiv AndAlso
@@ -302,9 +301,9 @@ Partial Public Module ModPVscout
     ' Runs after the general rule and overrides it, so the stricter 16000 limit wins. For example,
     ' an active settings MaxAbstand of 17000 passes the 18000 check above but is replaced here
     ' when Querverlegung is off.
-    If TypeOf g_Projekt.Gestell Is Gestellsystem.Zenlalio.TRfixEinlagigTrapez Then
+    If TypeOf g_Projekt.Gestell Is PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez Then
 
-      If Not CType(g_Projekt.Gestell, Gestellsystem.Zenlalio.TRfixEinlagigTrapez).Querverlegung Then
+      If Not CType(g_Projekt.Gestell, PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez).Querverlegung Then
 
         If g_SettingsApplication.Wartungsgang IsNot Nothing AndAlso
            g_SettingsApplication.Wartungsgang.Aktiv AndAlso

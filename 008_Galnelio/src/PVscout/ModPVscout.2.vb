@@ -9,7 +9,7 @@ Imports System.Math
 
 #End Region 'Imports
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
 #Region "Events"

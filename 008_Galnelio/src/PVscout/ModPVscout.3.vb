@@ -8,11 +8,9 @@ Imports Galnelio
 Imports Galnelio.Auslegung
 Imports Galnelio.Berechnung
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
-    Private s_Einstrahlung As Dictionary(Of String, List(Of Double))
-    Private s_Temperatur As Dictionary(Of String, List(Of Double))
 
 #Region "Stränge"
 

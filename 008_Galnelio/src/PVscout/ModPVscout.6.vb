@@ -9,14 +9,14 @@ Imports PVscout.Artikel
 Imports PVscout.Serialisation
 Imports My.Resources
 
-Namespace PVscout
+Namespace Global
     Partial Public Module ModPVscout
 
         ''' <summary>
         ''' Returns True only for the eight multi-tracker names below. The list is rebuilt on every
         ''' call, so adding a name here is all that is needed.
         ''' </summary>
-        Public Function IstSputnikMTWechselrichter(p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+        Public Function IstSputnikMTWechselrichter(p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
 
             Dim MTWRBezeichnungen As New List(Of String)
 
@@ -43,7 +43,7 @@ Namespace PVscout
         ''' (i.e. einen DiehlAko Wechselrichter, bei dem mindestens der Hauptschalter und die JBox
         ''' 'Raus' aus dem Angebot erhalten werden kann)
         ''' </summary>
-        Public Function IstDiehlAkoStandardWechselrichter(p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+        Public Function IstDiehlAkoStandardWechselrichter(p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
 
             ' Being in this list allows the main switch and junction box to be left out of a
             ' quote. Adding a name extends that to the model.
@@ -76,7 +76,7 @@ Namespace PVscout
         ''' <summary>
         ''' Gibt 'TRUE' zurück, wenn es sich um einen Wechselrichter der R3-Generation der DiehlAko handelt
         ''' </summary>
-        Public Function IstDiehlAkoR3Wechselrichter(p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+        Public Function IstDiehlAkoR3Wechselrichter(p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
 
             Dim DiehlAkoR3WRBezeichnungen As New List(Of String)
 

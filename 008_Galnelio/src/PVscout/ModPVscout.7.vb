@@ -6,14 +6,14 @@ Imports System.Linq
 
 Imports PVscout.Tools
 Imports Microsoft.VisualBasic
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
     ''' <summary>
     ''' True only when the inverter, taken as a string, equals one of the approved entries below. A
     ''' missing inverter returns False before the list is built.
     ''' </summary>
-    Public Function IstKACOTL3MWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOTL3MWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         ' The list is rebuilt and refilled from GetString on every call, so changes made to those
@@ -43,7 +43,7 @@ Partial Public Module ModPVscout
     ''' Same rule as the check above but with its own list; an inverter may match more than one
     ''' family if the same entry appears in both lists.
     ''' </summary>
-    Public Function IstKACOTL3XLWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOTL3XLWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)
@@ -67,7 +67,7 @@ Partial Public Module ModPVscout
     ''' <summary>
     ''' Works like the other family checks; only the four entries below count as approved.
     ''' </summary>
-    Public Function IstKACOXPHVWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOXPHVWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)
@@ -79,7 +79,7 @@ Partial Public Module ModPVscout
         Return l_FreigabeListe.Contains(p_Wechselrichter)
     End Function
 
-    Public Function IstKACOXPHVTLWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOXPHVTLWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)
@@ -95,7 +95,7 @@ Partial Public Module ModPVscout
     ''' <summary>
     ''' The list holds a single entry, so exactly one model string matches.
     ''' </summary>
-    Public Function IstKACOMWSTATIONWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOMWSTATIONWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)
@@ -108,7 +108,7 @@ Partial Public Module ModPVscout
     ''' Order of the entries does not matter to Contains, and an entry added more than once does not
     ''' change the result.
     ''' </summary>
-    Public Function IstKACOPOWWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOPOWWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)
@@ -176,7 +176,7 @@ Partial Public Module ModPVscout
     ''' The list holds a single entry, so exactly one model string matches; Nothing is rejected
     ''' first as in the other checks.
     ''' </summary>
-    Public Function IstKACOKWSTATIONWechselrichter(ByVal p_Wechselrichter As Artikel.Wechselrichter) As Boolean
+    Public Function IstKACOKWSTATIONWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         If p_Wechselrichter Is Nothing Then Return False
 
         Dim l_FreigabeListe As New List(Of String)

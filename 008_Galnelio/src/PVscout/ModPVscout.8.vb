@@ -14,10 +14,9 @@ Imports Galnelio.Interface.Kabel
 Imports Galnelio.Interface.Dachzeichnung
 Imports Galnelio.Interface.Auslegung.MehrereDaecher.UebergabeParameter
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
-	Public g_SettingsApplication As Settings
 
 #Region "Datenbank"
 #End Region

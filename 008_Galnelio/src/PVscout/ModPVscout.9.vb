@@ -18,7 +18,7 @@ Imports Velterex
 
 
 
-Namespace PVscout
+Namespace Global
 
 Partial Public Module ModPVscout
 

@@ -8,12 +8,10 @@ Imports Galnelio.Typ
 Imports Galnelio.Forms
 Imports StatusMonitor = Galnelio.Controls.StatusMonitor
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 #Region "Variablen explizit deklarieren"
 
-    Public g_infoTip As ToolTip
-    Public Const c_AnzahlDatenbanken As Integer = 13
 
 #End Region
 
@@ -215,7 +213,7 @@ Partial Public Module ModPVscout
     Private Sub ImportWechselrichterpaketDatenbank()
         'öffnet ein Explorerfenster, in dem die csv-Datei ausgewählt wird
         Dim FileDlg As OpenFileDialog
-        Dim WechselrichterA As List(Of Artikel.Wechselrichterpaket) 'wird die Liste, die serialisiert werden soll.
+        Dim WechselrichterA As List(Of PVscout.Artikel.Wechselrichterpaket) 'wird die Liste, die serialisiert werden soll.
         Dim liZ As Integer
         Dim liFehlerZeilen As Integer
         Dim lsFehlerMeldungen As String
@@ -225,11 +223,11 @@ Partial Public Module ModPVscout
         Dim lsEingeleseneZeile As String
         'hier werden die einzelnen Werte einer Zeile gespeichert
         Dim lsZeilenInhalt() As String
-        Dim ArtikelA As Artikel.Wechselrichterpaket
+        Dim ArtikelA As PVscout.Artikel.Wechselrichterpaket
         Dim liPassendeSpeicher() As String
 
         FileDlg = New OpenFileDialog()
-        WechselrichterA = New List(Of Artikel.Wechselrichterpaket)
+        WechselrichterA = New List(Of PVscout.Artikel.Wechselrichterpaket)
 
         FileDlg.DefaultExt = "csv"
         FileDlg.Filter = "CSV-Dateien (*.csv)|*.csv"
@@ -261,7 +259,7 @@ Partial Public Module ModPVscout
             lsZeilenInhalt = Split(lsEingeleseneZeile, ";")
 
             'neuen Artikel definieren
-            ArtikelA = New Artikel.Wechselrichterpaket()
+            ArtikelA = New PVscout.Artikel.Wechselrichterpaket()
             ' A new Guid is generated on every import, so IDs differ between imports of the same
             ' file.
             ArtikelA.ID = Guid.NewGuid()

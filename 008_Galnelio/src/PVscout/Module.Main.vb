@@ -22,7 +22,7 @@ Imports System.Collections.Generic
 Imports Galnelio.Verschattung
 Imports Galnelio.Dachzeichnung.Controls
 
-Namespace PVscout
+Namespace Global
     Partial Public Module ModPVscout
 
 
@@ -49,13 +49,13 @@ Namespace PVscout
                         g_projekt.Auslegung.DatenDachzeichnung = CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung.getDatenDachzeichnung(CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung.Daten, False, True)
                         aktualisiereAnzeige(0)
                     Else
-                        Dim l_DatenDachzeichnung As New Dachzeichnung.DatenDachzeichnung
+                        Dim l_DatenDachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
                         l_DatenDachzeichnung.Index = 0
                         g_projekt.Auslegung.DatenDachzeichnung = l_DatenDachzeichnung
                         aktualisiereAnzeige(0)
                     End If
                 Else
-                    Dim l_NeueDatenDachzeichnung As New Dachzeichnung.DatenDachzeichnung
+                    Dim l_NeueDatenDachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
                     g_projekt.Auslegung.DatenDachzeichnung = l_NeueDatenDachzeichnung
                     aktualisiereAnzeige(0)
                 End If

@@ -6,7 +6,7 @@ Imports System.Drawing
 Imports Galnelio.Web
 
 
-Namespace PVscout
+Namespace Global
 Partial Public Module ModPVscout
 
 #Region "Konstanten"
