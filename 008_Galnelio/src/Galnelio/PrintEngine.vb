@@ -14,7 +14,7 @@ Public Class PrintEngine
     Public Sub New(ByVal p_LicensedVersion As Boolean, _
 ByVal p_funcGetTextByTextKey As PVscout.PrintEngine.delegateGetTextByTextKey, _
 ByVal p_funcGetTextByTextNumber As PVscout.PrintEngine.delegateGetTextByTextNumber, _
-ByVal p_Project As Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of Integer, Integer) = Nothing)
+ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of Integer, Integer) = Nothing)
         MyBase.New(p_LicensedVersion, p_funcGetTextByTextKey, p_funcGetTextByTextNumber, p_Project)
 
     End Sub

@@ -13,6 +13,88 @@ Namespace Galnelio.PVscout
   Public MustInherit Class PrintEngine
     Inherits Global.Galnelio.Druck.PrintEngine
 
+    ''' <summary>
+    ''' Seiten, deren Anzahl der Anwender vorgibt; der Wert ist der Schlüssel in dictAnzahlen
+    ''' (die Nummer des Druckteils in DruckAuswahl.enumWasIstZuDrucken).
+    ''' </summary>
+    Public Enum Seiten
+      Auslegung = 3
+    End Enum
+
+    ''' <summary>
+    ''' Vom Anwender vorgegebene Anzahl je Druckteil (Schlüssel: Nummer des Druckteils).
+    ''' </summary>
+    Public Shared dictAnzahlen As Dictionary(Of Integer, Integer)
+
+    Protected m_FontInfoblock As Font
+    Protected m_FontInfoblockBeschreibung As Font
+    Protected m_fontAnwenderdatenKopfzeile As Font
+    Protected m_fontProjektdatenKopfzeile As Font
+    Protected m_fontErwerbVollversionKopfzeile As Font
+    Protected m_fontProjektdatenErgaenzendKopfzeile As Font
+    Protected m_fontHeadlineMain As Font
+    Protected m_fontHeadlineSub As Font
+    Protected m_fontTechnischerRahmen As Font
+    Protected m_FontFusszeile As Font
+    Protected m_FontFusszeileSmall As Font
+    Protected m_brushHauptUeberschriftBackColor As Brush
+    Protected m_penHauptUeberschriftBorder As Pen
+
+    Private m_Project As Global.Projekt
+
+    ' Stand des Blocksatzdrucks über Seiten hinweg
+    Private lastLine As Integer
+    Private lastWord As Integer
+    Private wortWarFlag As Boolean
+    Private formatierungAktiv As Boolean
+    Private FooterSize As Single
+    Private lastFormatedBlocktextHeight As Single
+    Private formatStartFlagList As New Dictionary(Of String, FontStyle)
+    Private formatEndFlagList As New Dictionary(Of String, FontStyle)
+
+    Public Sub New(ByVal p_LicensedVersion As Boolean, ByVal p_funcGetTextByTextKey As delegateGetTextByTextKey, ByVal p_funcGetTextByTextNumber As delegateGetTextByTextNumber, ByVal p_Project As Global.Projekt)
+      MyBase.New(p_LicensedVersion, p_funcGetTextByTextKey, p_funcGetTextByTextNumber)
+      m_Project = p_Project
+      initFonts()
+      initBrushes()
+      initPens()
+    End Sub
+
+    ''' <summary>
+    ''' Das Projekt, dessen Daten gedruckt werden.
+    ''' </summary>
+    Public ReadOnly Property ProjectPVscout() As Global.Projekt
+      Get
+        Return m_Project
+      End Get
+    End Property
+
+    ''' <summary>
+    ''' True, wenn der Anwender Seitenanzahlen vorgegeben hat (Mehrfachdruck einzelner Seiten).
+    ''' </summary>
+    Public Shared Function MultiSeitenDruck() As Boolean
+      Return dictAnzahlen IsNot Nothing
+    End Function
+
+    Public ReadOnly Property MultiSeitenModus() As Boolean
+      Get
+        Return MultiSeitenDruck()
+      End Get
+    End Property
+
+    ''' <summary>
+    ''' Zwischenüberschrift über die Breite des Bereichs; gibt die verbrauchte Höhe zurück.
+    ''' </summary>
+    Public Function doPrintHeadlineSub(ByVal p_auchDrucken As Boolean, ByVal p_printingArea As RectangleF, Optional ByVal p_HeadlineText As String = "") As Single
+      Dim hoehe As Single
+      If String.IsNullOrEmpty(p_HeadlineText) Then Return 0
+      hoehe = MeasureString(p_HeadlineText, m_fontHeadlineSub, p_printingArea.Width).Height
+      If p_auchDrucken Then
+        doPrintText(p_HeadlineText, m_fontHeadlineSub, New RectangleF(p_printingArea.Left, p_printingArea.Top, p_printingArea.Width, hoehe), Alignment.LinksOben)
+      End If
+      Return hoehe + 2
+    End Function
+
     ' Vorgaben für die Schriftarten im Header oder Footer
     ' alle Variablen können nur einmal initalisiert werden, nach aufruf der init Funktionen
     Private Sub initFonts()
