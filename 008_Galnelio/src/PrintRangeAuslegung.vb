@@ -288,7 +288,7 @@ Partial Public Class PrintRangeAuslegung
         groesseDerFusszeile = Engine.Graphics.MeasureString("", m_FontFusszeileDachhaken)
         fusszeilenTextHeight = groesseDerFusszeile.Height
 
-        fusszeilenText = Engine.getLocalizedString("")
+        fusszeilenText = Engine.getText("")
 
         '-----
         ' Hinweistext einfügen
@@ -308,11 +308,11 @@ Partial Public Class PrintRangeAuslegung
         If p_InfoBlock Then
             groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 15
-            Engine.DrawString(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         Else
             groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 5
-            Engine.DrawString(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         ' Stays 0 unless a hint is drawn.
@@ -321,7 +321,7 @@ Partial Public Class PrintRangeAuslegung
         If Not String.IsNullOrEmpty(hinweistext) Then
             groesseDerFusszeile = Engine.Graphics.MeasureString(hinweistext, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             hinweisTextHeight = groesseDerFusszeile.Height + 5
-            Engine.DrawString(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            Engine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - fusszeilenTextHeight, p_rect.Width, p_rect.Height - fusszeilenTextHeight - hinweisTextHeight)
@@ -407,9 +407,9 @@ Partial Public Class PrintRangeAuslegung
         ' der Grafik Block
         '-----
         If p_verschaltungWieOft > 1 Then
-            infoBlockDrawHeight = Engine.DrawHeadline(True, p_printingArea, Engine.getLocalizedString("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
+            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
         Else
-            infoBlockDrawHeight = Engine.DrawHeadline(True, p_printingArea, Engine.getLocalizedString("") & "" & CStr(p_VerschaltungsID + 1))
+            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1))
         End If
 
         p_printingArea = transformRectangleF(p_printingArea, 0, infoBlockDrawHeight)
@@ -419,9 +419,9 @@ Partial Public Class PrintRangeAuslegung
             '-----
             ' der KeyValueBlock
             '-----
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getLocalizedString("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getLocalizedString("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
         End If
 
         ' Leaves a 2-unit gap between the text and the diagram.

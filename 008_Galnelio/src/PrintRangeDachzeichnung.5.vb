@@ -117,7 +117,7 @@ Partial Public Class PrintRangeDachzeichnung
         textBox = druckeLegendeText(textBox, p_DDZ)
 
         ' The frame is drawn last, on top of the legend contents.
-        PrintEngine.DrawRectangle(getRahmenstift(), maßBox)
+        PrintEngine.doPrintRectangle(getRahmenstift(), maßBox)
     End Sub
 
     <System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
@@ -132,7 +132,7 @@ Partial Public Class PrintRangeDachzeichnung
         ' The frame is drawn one unit lower, and Y is restored so the boxes below start from the
         ' unshifted top.
         maßBox.Y = maßBox.Y + 1
-        PrintEngine.DrawRectangle(getRahmenstift(), maßBox)
+        PrintEngine.doPrintRectangle(getRahmenstift(), maßBox)
         maßBox.Y = maßBox.Y - 1
 
         ' The four dimensioned variants get a taller dimension legend and no compass. All other
@@ -159,7 +159,7 @@ Partial Public Class PrintRangeDachzeichnung
         strangverschaltungsBox = New RectangleF(maßBox.Left, maßBox.Top, maßBox.Width, CSng(maßBox.Width * 0.3))
 
         maßBox.Y = maßBox.Y + 1
-        PrintEngine.DrawRectangle(getRahmenstift(), maßBox)
+        PrintEngine.doPrintRectangle(getRahmenstift(), maßBox)
         maßBox.Y = maßBox.Y - 1
 
         strangverschaltungsBox = druckeStrangverschaltung(strangverschaltungsBox, p_DDZ)
@@ -185,7 +185,7 @@ Partial Public Class PrintRangeDachzeichnung
         p_printingArea.Width = p_printingArea.Width - 1
         p_printingArea.Y = p_printingArea.Y - 4
 
-        titelHoehe = PrintEngine.doPrintUeberschrift(True, p_printingArea, PrintEngine.getText(""), getUeberschriftSchrift())
+        titelHoehe = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(""), getUeberschriftSchrift())
         p_printingArea = PrintEngine.verschiebeBereich(p_printingArea, 0, titelHoehe)
 
         p_printingArea.Y = p_printingArea.Y - 4
@@ -195,7 +195,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' The frame uses the area returned for the text, so it encloses exactly what was printed.
         ' The caller gets the same area.
-        PrintEngine.DrawRectangle(getFreitextRahmenstift(), p_printingArea)
+        PrintEngine.doPrintRectangle(getFreitextRahmenstift(), p_printingArea)
 
         Return p_printingArea
     End Function

@@ -78,7 +78,7 @@ Partial Public Class PrintRangeDachzeichnung
         anzahlZeilenInfoblock = 13
 
         ' hoehe des titels und einer zeile bestimmen
-        hoeheTitel = PrintEngine.druckeUeberschrift(False, p_printingArea, "")
+        hoeheTitel = PrintEngine.doPrintHeadlineSub(False, p_printingArea, "")
         sizeText = PrintEngine.MeasureString("", m_FontInfoblock)
         zeilenHoehe = sizeText.Height
 
@@ -119,7 +119,7 @@ Partial Public Class PrintRangeDachzeichnung
             End If
 
             rc = New RectangleF(p_printingArea.Left, aktuellerY, p_printingArea.Width, 0.0F)
-            aktuellerY += PrintEngine.druckeUeberschrift(True, rc, text)
+            aktuellerY += PrintEngine.doPrintHeadlineSub(True, rc, text)
             blockY = aktuellerY
 
             ' dachkontur zeichnen
@@ -161,35 +161,35 @@ Partial Public Class PrintRangeDachzeichnung
                 ' doPrintDreispaltig returns the label rectangle for the next row. The value and
                 ' unit rectangles must follow its Y. Otherwise every later value and unit would
                 ' print on the first row.
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.PositionX), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionX), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.PositionY), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionY), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.Breite), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.Hoehe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.Neigung), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Neigung), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(CDec(modul.AnzahlModuleHorizontal)), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleHorizontal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(CDec(modul.AnzahlModuleVertikal)), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleVertikal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(CDec(modul.AnzahlModule)), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModule)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -202,21 +202,21 @@ Partial Public Class PrintRangeDachzeichnung
 
                         ' The printed value is 100 times the stored one. Example: 0.25 prints as
                         ' 25.
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.ReihenAbstand * 100), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.ReihenAbstand * 100), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.ModulAbstand * 100), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.ModulAbstand * 100), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
                     Else
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.ModulAbstandHorizontal * 100), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.ModulAbstandHorizontal * 100), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(modul.ModulAbstandVertikal * 100), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.ModulAbstandVertikal * 100), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -234,15 +234,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                 ' The position comes from the first corner point. The object must be an Item with
                 ' at least one corner point, or this line throws.
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(DirectCast(dacheinfuegung, Item).ListeEckpunkteVonLinksUnten_m(0).X), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(DirectCast(dacheinfuegung, Item).ListeEckpunkteVonLinksUnten_m(0).X), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(DirectCast(dacheinfuegung, Item).ListeEckpunkteVonLinksUnten_m(0).Y), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(DirectCast(dacheinfuegung, Item).ListeEckpunkteVonLinksUnten_m(0).Y), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), p_DDZ.ListeDachobjekte(i).Bezeichnung, PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), p_DDZ.ListeDachobjekte(i).Bezeichnung, PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -252,15 +252,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objGiebelgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objGiebelgaube.Breite), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objGiebelgaube.Tiefe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Tiefe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objGiebelgaube.Hoehe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -272,15 +272,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objSchleppgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objSchleppgaube.Breite), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objSchleppgaube.Laenge), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objSchleppgaube.Hoehe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -292,15 +292,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminEckig IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objKaminEckig.Breite), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objKaminEckig.Laenge), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objKaminEckig.Hoehe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -312,11 +312,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminRund IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objKaminRund.Durchmesser), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Durchmesser), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objKaminRund.Hoehe), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -328,11 +328,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objDachfenster IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objDachfenster.Breite), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(objDachfenster.Laenge), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -341,11 +341,11 @@ Partial Public Class PrintRangeDachzeichnung
                 Else
 
                     ' sonstiges hindernis: abmessungen in m
-                    rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(dacheinfuegung.Groesse.Width / 1000), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                    rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(dacheinfuegung.Groesse.Width / 1000), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                     rcWert.Y = rc.Y
                     rcEinheit.Y = rc.Y
 
-                    rc = PrintEngine.doPrintDreispaltig(PrintEngine.getSprachText(""), CStr(dacheinfuegung.Groesse.Height / 1000), PrintEngine.getSprachText(""), rc, rcWert, rcEinheit)
+                    rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(dacheinfuegung.Groesse.Height / 1000), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                     rcWert.Y = rc.Y
                     rcEinheit.Y = rc.Y
 

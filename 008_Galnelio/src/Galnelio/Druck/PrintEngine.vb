@@ -388,6 +388,26 @@ Namespace Galnelio.Druck
 
 #End Region
 
+#Region "Texte"
+
+    ''' <summary>
+    ''' Text zum Textschlüssel über die Sprachfunktion; ohne sie der Schlüssel selbst.
+    ''' </summary>
+    Public Overridable Function getText(ByVal p_TextKey As String) As String
+      If m_funcGetTextByTextKey Is Nothing Then Return p_TextKey
+      Return m_funcGetTextByTextKey(p_TextKey)
+    End Function
+
+    ''' <summary>
+    ''' Text zur Textnummer über die Sprachfunktion; ohne sie die Nummer als Text.
+    ''' </summary>
+    Public Overridable Function getText(ByVal p_TextNumber As Integer) As String
+      If m_funcGetTextByTextNumber Is Nothing Then Return p_TextNumber.ToString
+      Return m_funcGetTextByTextNumber(p_TextNumber)
+    End Function
+
+#End Region
+
 #Region "Rahmen (von den Ableitungen bestimmt)"
 
     Public MustOverride Function doPrintFrame(ByVal p_auchDrucken As Boolean, ByVal p_DruckeAuchAnwenderInformationen As Boolean, _

@@ -137,7 +137,7 @@ Namespace Galnelio.PVscout
     ''' <param name="p_TextKey"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function getText(ByVal p_TextKey As String) As String
+    Public Overrides Function getText(ByVal p_TextKey As String) As String
 
       ' Without a lookup delegate the key itself is printed.
       If m_funcGetTextByTextKey Is Nothing Then
@@ -154,7 +154,7 @@ Namespace Galnelio.PVscout
     ''' <param name="p_TextNumber"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function getText(ByVal p_TextNumber As Integer) As String
+    Public Overrides Function getText(ByVal p_TextNumber As Integer) As String
 
       ' Without a lookup delegate the number is printed as text.
       If m_funcGetTextByTextNumber Is Nothing Then

@@ -91,9 +91,9 @@ Partial Public Class PrintRangeACPlan
     ''' line drawn earlier beneath it.
     ''' </summary>
     Private Sub zeichneUV(ByVal p_pen As Pen, ByVal p_brush_black As Brush, ByVal p_rechteck As Rectangle, ByVal p_beschriftungUV As String, ByVal p_sfCenter As StringFormat)
-        m_PrintEngine.FillRectangle(Brushes.White, p_rechteck)
-        m_PrintEngine.DrawRectangle(p_pen, p_rechteck)
-        m_PrintEngine.DrawString(p_beschriftungUV, m_Druck_ACAnschlussplan_Beschriftung_Klein, p_brush_black, p_rechteck, p_sfCenter)
+        m_PrintEngine.doPrintRectangle(Brushes.White, p_rechteck)
+        m_PrintEngine.doPrintRectangle(p_pen, p_rechteck)
+        m_PrintEngine.doPrintText(p_beschriftungUV, m_Druck_ACAnschlussplan_Beschriftung_Klein, p_brush_black, p_rechteck, p_sfCenter)
     End Sub
 
     Private Sub zeichneLinieUndBeschriftungZwischenUVundHV(ByVal p_pen As Pen, ByVal p_ptsLinieUVEndeHV As PointF, ByVal p_y_pos As Single, ByVal p_height As Single, ByVal p_beschriftungverbindung As String)
@@ -104,19 +104,19 @@ Partial Public Class PrintRangeACPlan
         ' l_x is half the span, so a line from 100 to 300 gives l_x = 100 and a midpoint at 200.
         l_x = (p_ptsLinieUVEndeHV.Y - p_ptsLinieUVEndeHV.X) / 2
 
-        m_PrintEngine.DrawLine(p_pen, p_ptsLinieUVEndeHV.X, p_y_pos, p_ptsLinieUVEndeHV.Y, p_y_pos)
+        m_PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X, p_y_pos, p_ptsLinieUVEndeHV.Y, p_y_pos)
 
         ' The label text is compared as a number, so a connection count of zero draws only the
         ' plain line, with no slash and no text.
         If p_beschriftungverbindung > 0 Then
             'Zwischenverbindung mit Beschriftung
-            m_PrintEngine.DrawLine(p_pen, p_ptsLinieUVEndeHV.X + l_x + p_height / 6, p_y_pos - p_height / 4, p_ptsLinieUVEndeHV.X + l_x - p_height / 6, p_y_pos + p_height / 4)
+            m_PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X + l_x + p_height / 6, p_y_pos - p_height / 4, p_ptsLinieUVEndeHV.X + l_x - p_height / 6, p_y_pos + p_height / 4)
 
             l_SizeInpText = m_PrintEngine.MeasureString(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein)
 
             ' The text starts at the midpoint and sits one height plus half a unit above the line.
             ' Its box is sized to the measured text.
-            m_PrintEngine.DrawString(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_ptsLinieUVEndeHV.X + l_x), CInt(p_y_pos - p_height - 0.5), CInt(l_SizeInpText.Width), CInt(l_SizeInpText.Height)), PrintEngine.Alignment.NachRechts)
+            m_PrintEngine.doPrintText(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_ptsLinieUVEndeHV.X + l_x), CInt(p_y_pos - p_height - 0.5), CInt(l_SizeInpText.Width), CInt(l_SizeInpText.Height)), PrintEngine.Alignment.NachRechts)
         End If
 
     End Sub

@@ -250,7 +250,7 @@ Namespace Galnelio.PVscout
         Private Sub verkabelungzeichneKaro(ByVal p_rect As Drawing.Rectangle)
 
             ' White is painted over whatever lies beneath the rectangle.
-            PrintEngine.FillRectangle(New SolidBrush(Color.White), p_rect)
+            PrintEngine.doPrintRectangle(New SolidBrush(Color.White), p_rect)
         End Sub
 
 
@@ -271,7 +271,7 @@ Namespace Galnelio.PVscout
             ' 2 = 90.
             indend = (areaWidth - rowHeight) / 2.0!
 
-            headlineHeight = PrintEngine.DrawHeadline(True, p_printingArea, _
+            headlineHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, _
                 PrintEngine.GetText("") & CStr(p_StreckenNummer))
 
             ' Every step returns the remaining area below what it printed, so the order of the
@@ -361,7 +361,7 @@ Namespace Galnelio.PVscout
             ' The two segments leave the centre point of the row in opposite directions. For
             ' example, with a stroke height of 6 they run from (x+w, c) to (x+w+3, c-3) and to
             ' (x+w-3, c+3), forming one 45° slash 6 units tall.
-            PrintEngine.DrawLine(m_penBlackAuslegungNormal, _
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, _
                 CSng(m_CursorX + p_width), _
                 CSng(m_CursorY + (m_AuslegungSchaltbildHeight / 2)), _
                 CSng(m_CursorX + p_width + (m_verkabelungStrichHoehe / 2)), _
@@ -369,7 +369,7 @@ Namespace Galnelio.PVscout
                     m_CursorY + (m_AuslegungSchaltbildHeight / 2) - _
                     (m_verkabelungStrichHoehe / 2)))
 
-            PrintEngine.DrawLine(m_penBlackAuslegungNormal, _
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, _
                 CSng(m_CursorX + p_width), _
                 CSng(m_CursorY + (m_AuslegungSchaltbildHeight / 2)), _
                 CSng(m_CursorX + p_width - (m_verkabelungStrichHoehe / 2)), _
@@ -413,7 +413,7 @@ Namespace Galnelio.PVscout
                                 (m_verkabelungStrichHoehe / 2) - textHeight), textWidth, _
                             textHeight)
 
-                    PrintEngine.DrawString(CStr(p_anzahlStraenge), Me.m_fontArial10Regular, _
+                    PrintEngine.doPrintText(CStr(p_anzahlStraenge), Me.m_fontArial10Regular, _
                                                  textrectangle, _
                                                  Galnelio.Druck.PrintEngine.Alignment.Center)
 
@@ -451,7 +451,7 @@ Namespace Galnelio.PVscout
                         m_CursorY + m_AuslegungSchaltbildHeight - textHeight - 0.1), textWidth, _
                     textHeight)
 
-            PrintEngine.DrawString(p_StreckenBezeichnung, Me.m_fontArial10Regular, _
+            PrintEngine.doPrintText(p_StreckenBezeichnung, Me.m_fontArial10Regular, _
                                          textrectangle, _
                                          Galnelio.Druck.PrintEngine.Alignment.Center)
 

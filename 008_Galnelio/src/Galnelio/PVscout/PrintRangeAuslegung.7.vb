@@ -280,24 +280,24 @@ Partial Public Class PrintRangeAuslegung
             pvGeneratorDreieckHeight = kleineGenerator * m_AuslegungProcentDreieckHoeheImPVGenerator
 
             'oberer Generator
-            m_engine.DrawRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, kleineGenerator, kleineGenerator)
+            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, kleineGenerator, kleineGenerator)
 
             'unterer Generator
-            m_engine.DrawRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, kleineGenerator, kleineGenerator)
+            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, kleineGenerator, kleineGenerator)
 
             'Dreieck oberer Generator
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus)
 
             'Dreieck unterer Generator
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight)
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand)
 
             'Leitungen zum Ystecker
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2)
             ' The second feed line sits one small field plus the gap below the first, at the
             ' middle of the lower field.
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator)
 
             DrucktextAnPrintRange(m_engine, m_engine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
@@ -307,11 +307,11 @@ Partial Public Class PrintRangeAuslegung
         Else
 
             'ein Generator
-            m_engine.DrawRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, pvGeneratorWidth, pvGeneratorWidth)
+            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, pvGeneratorWidth, pvGeneratorWidth)
 
             'Dreieck
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus)
 
             DrucktextAnPrintRange(m_engine, m_engine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
@@ -348,10 +348,10 @@ Partial Public Class PrintRangeAuslegung
             linienAbstand += pvGeneratorWidth * m_AuslegungProcentKleinesFeldZuGrossenFeldSize / 2
 
             'obere Leitung
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand)
 
             'untere Leitung
-            m_engine.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand)
+            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand)
 
             If p_verkabelungZeichnenDrucken = True Then
                 ' The line offsets are rounded to Integer by CInt, while the half width stays

@@ -228,7 +228,7 @@ Namespace Galnelio.PVscout
 
                 ' The socket cutout is vertically centred on the middle line. For a height of 20
                 ' it spans x 4..14 and y 8..12.
-                PrintEngine.doFillRectangle(ErzeugeResource_Brush_Hellgrau, matchbuchsenausschnitt)
+                PrintEngine.doPrintRectangle(ErzeugeResource_Brush_Hellgrau, matchbuchsenausschnitt)
 
                 'Mache eine Verlängerung bis zum rechten Rand
 

@@ -287,7 +287,7 @@ Partial Public Class PrintRangeDCPlan
         ' The band height is one line of the bold font, measured on a single character.
         lSchriftgroesse = PrintEngine.Graphics.MeasureString("X", m_fontArial10Bold)
         lHoeheUeberschrift = lSchriftgroesse.Height
-        PrintEngine.FillRectangle(m_brushGrauLight, p_rect.X, p_rect.Y, p_rect.Width, lHoeheUeberschrift)
+        PrintEngine.doPrintRectangle(m_brushGrauLight, p_rect.X, p_rect.Y, p_rect.Width, lHoeheUeberschrift)
         lVerschaltung = String.Empty
 
         ' With more than one wiring group, the heading gets the group count as a prefix, e.g.

@@ -362,7 +362,7 @@ Partial Public Class PrintRangeDCPlan
         druckeKenndaten(BezugrechteckSmall, BezugrechteckOvehrAll.Top - y_abstandFusszeilebreich)
 
         If m_ZeicheneDebugausgabe Then
-            printEngine.DrawRectangle(m_penBlackDotted, BezugrechteckOvehrAll.X, BezugrechteckOvehrAll.Y, BezugrechteckOvehrAll.Width, BezugrechteckOvehrAll.Height)
+            printEngine.doPrintRectangle(m_penBlackDotted, BezugrechteckOvehrAll.X, BezugrechteckOvehrAll.Y, BezugrechteckOvehrAll.Width, BezugrechteckOvehrAll.Height)
         End If
 
         With m_Verschaltung

@@ -36,7 +36,7 @@ Namespace Galnelio.PVscout
 
       dummyHoehe = p_printingArea.Height
 
-      dummy = PrintEngine.PrintUeberschrift(True, p_printingArea, PrintEngine.Translate(L.Tools.Translate(36742)), FontUeberschrift)
+      dummy = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(L.Tools.Translate(36742)), FontUeberschrift)
 
       p_printingArea = PrintEngine.SubtractFromRectangle(p_printingArea, 0, dummy)
 
@@ -65,9 +65,9 @@ Namespace Galnelio.PVscout
         ' With hook gear the text also shows the size plus 0.24 in X and 0.28 in Y, so 1.587 also
         ' prints as 1.827.
         If TypeOf p_DDZ.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren AndAlso DirectCast(p_DDZ.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).MitHakengetriebe Then
-          size_dummy = PrintEngine.Print(String.Format(PrintEngine.Translate(L.Tools.Translate(36796)), betrag_Abstaende, betrag_AbstaendeY, betrag_Abstaende + 0.24, betrag_AbstaendeY + 0.28), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+          size_dummy = PrintEngine.Print(String.Format(PrintEngine.getText(L.Tools.Translate(36796)), betrag_Abstaende, betrag_AbstaendeY, betrag_Abstaende + 0.24, betrag_AbstaendeY + 0.28), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
         Else
-          size_dummy = PrintEngine.Print(String.Format(PrintEngine.Translate(L.Tools.Translate(36894)), betrag_Abstaende, betrag_AbstaendeY), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+          size_dummy = PrintEngine.Print(String.Format(PrintEngine.getText(L.Tools.Translate(36894)), betrag_Abstaende, betrag_AbstaendeY), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
         End If
 
         dummyAbstandy = size_dummy.Height
@@ -86,7 +86,7 @@ Namespace Galnelio.PVscout
 
       Next
 
-      size_dummy = PrintEngine.Print(PrintEngine.Translate(L.Tools.Translate(36994)), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+      size_dummy = PrintEngine.Print(PrintEngine.getText(L.Tools.Translate(36994)), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
       dummyAbstandy = size_dummy.Height
 
       p_printingArea.Y += dummyAbstandy
@@ -113,7 +113,7 @@ Namespace Galnelio.PVscout
 
       dummyY = sizefDummy.Height
 
-      headerText = PrintEngine.Translate(L.Tools.Translate(37076))
+      headerText = PrintEngine.getText(L.Tools.Translate(37076))
 
       ' dummyErhoehung stays 0, so it shifts neither footer box.
       dummyErhoehung = 0
@@ -302,9 +302,9 @@ Namespace Galnelio.PVscout
       textRectRechts.Y = CSng(p_pathObjekt.GetBounds().Y + Math.Max(textRect.Height, textRectRechts.Height) * 1.5)
 
       ' Beschriftung der Dachzeichnungsitems Strangverschaltung ausdrucken
-      PrintEngine.DrawString(L.Tools.Translate(37126), newFont, p_brushFillRegion, textRect, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
+      PrintEngine.doPrintText(L.Tools.Translate(37126), newFont, p_brushFillRegion, textRect, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
 
-      PrintEngine.DrawString(L.Tools.Translate(362), newFont, p_brushFillRegion, textRectRechts, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
+      PrintEngine.doPrintText(L.Tools.Translate(362), newFont, p_brushFillRegion, textRectRechts, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
 
     End Sub
 

@@ -111,7 +111,7 @@ Partial Public Class PrintRangeDachzeichnung : Inherits Galnelio.Druck.PrintRang
 				Me.PrintEngine.RotateTransform(-90.0F)
 
 				' Labels show the unscaled bounds, while the text box uses the scaled length.
-				Me.PrintEngine.DrawString(Uebersetzung.GetText("") & gp.GetBounds().Height.ToString(""), _
+				Me.PrintEngine.doPrintText(Uebersetzung.GetText("") & gp.GetBounds().Height.ToString(""), _
 					 textFont, Brushes.Black, _
 					 New Rectangle(0, 0, CInt(gp.GetBounds().Height * p_faktor), CInt(p_offsetFuerMasspfeilUntenUndLinks / 2)), _
 					 Galnelio.Druck.PrintEngine.Alignment.Center)
@@ -122,7 +122,7 @@ Partial Public Class PrintRangeDachzeichnung : Inherits Galnelio.Druck.PrintRang
 				' turned system.
 				Me.PrintEngine.TranslateTransform(-(pUrsprung.X - p_offsetFuerMasspfeilUntenUndLinks), -pUrsprung.Y)
 
-				Me.PrintEngine.DrawString(Uebersetzung.GetText("") & gp.GetBounds().Width.ToString(""), _
+				Me.PrintEngine.doPrintText(Uebersetzung.GetText("") & gp.GetBounds().Width.ToString(""), _
 					 textFont, Brushes.Black, _
 					 New Rectangle(CInt(pUrsprung.X), CInt(pUrsprung.Y), CInt(gp.GetBounds().Width * p_faktor), CInt(p_offsetFuerMasspfeilUntenUndLinks / 2)), _
 					 Galnelio.Druck.PrintEngine.Alignment.Center)

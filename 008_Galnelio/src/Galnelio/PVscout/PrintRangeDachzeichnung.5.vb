@@ -57,9 +57,9 @@ Partial Public Class PrintRangeDachzeichnung
             For index = 0 To p_arrDachakenPunkte.Length - 1 Step 1
                 Dim rect As New RectangleF(p_arrDachakenPunkte(index).X - p_radius_mm / 2.0F, p_arrDachakenPunkte(index).Y - p_radius_mm / 2.0F, p_radius_mm, 2 * p_radius_mm)
                 If p_arrDachakenGesetzt(index) Then
-                    Me.PrintEngine.FillEllipse(p_SolidBrushFillDachhakenGesetzt, rect)
+                    Me.PrintEngine.doPrintEllipse(p_SolidBrushFillDachhakenGesetzt, rect)
                 Else
-                    Me.PrintEngine.FillEllipse(p_SolidBrushFillDachhakenNichtGesetzt, rect)
+                    Me.PrintEngine.doPrintEllipse(p_SolidBrushFillDachhakenNichtGesetzt, rect)
                 End If
             Next
         End If

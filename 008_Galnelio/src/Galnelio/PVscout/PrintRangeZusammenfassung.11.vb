@@ -82,7 +82,7 @@ Partial Public Class PrintRangeZusammenfassung
            g_projekt.getAnlagendaten().getTyp() = "" AndAlso _
            Not g_projekt.isAusnahme() Then
 
-            Me.Engine.DrawString(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             ' Each warning is followed by 5 units of vertical space.
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
@@ -90,14 +90,14 @@ Partial Public Class PrintRangeZusammenfassung
         ElseIf auslastung >= 30 AndAlso auslastung < 100 AndAlso _
            g_projekt.getAnlagendaten().getTyp() = "" Then
 
-            Me.Engine.DrawString(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
 
         ElseIf auslastung >= 100 AndAlso _
            g_projekt.getAnlagendaten().getTyp() = "" Then
 
-            Me.Engine.DrawString(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
         End If

@@ -41,7 +41,7 @@ Namespace Galnelio.PVscout
 
                 'Aluminium
                 '##########################################################################
-                wHoeheAlu = m_printEngine.doPrintHeadline(True, p_printingArea, m_printEngine.getText(Sprache.getString(48696)))
+                wHoeheAlu = m_printEngine.doPrintHeadlineSub(True, p_printingArea, m_printEngine.getText(Sprache.getString(48696)))
                 ' Moves the area below the headline and shrinks its height by the same amount, so
                 ' the first line does not overprint the headline.
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAlu)
@@ -75,7 +75,7 @@ Namespace Galnelio.PVscout
 
                 'andere Materialien
                 '##########################################################################
-                wHoeheAndere = m_printEngine.doPrintHeadline(True, p_printingArea, m_printEngine.getText(Sprache.getString(50024)))
+                wHoeheAndere = m_printEngine.doPrintHeadlineSub(True, p_printingArea, m_printEngine.getText(Sprache.getString(50024)))
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAndere)
 
                 p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _

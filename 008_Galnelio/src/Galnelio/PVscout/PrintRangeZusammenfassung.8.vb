@@ -45,7 +45,7 @@ Partial Public Class PrintRangeZusammenfassung
         If p_printingArea.Bottom < p_printingArea.Top + metaHeight + 80 Then Return False
 
         ' The title is printed on every call, so continuation pages repeat it.
-        metaHeight = Me.Engine.PrintTitle(True, p_printingArea, Me.Engine.GetText("Anlagendaten"))
+        metaHeight = Me.Engine.doPrintHeadlineSub(True, p_printingArea, Me.Engine.GetText("Anlagendaten"))
         p_printingArea = Me.doNewLine(p_printingArea, 0.0F, metaHeight)
 
         dachZeilenHoehe = 0.0F
@@ -68,7 +68,7 @@ Partial Public Class PrintRangeZusammenfassung
             textGroesse = Me.Engine.MeasureString(Text, m_fontsKey)
             ' The rectangle is only as wide as the measured text plus 5, so the name stays on one
             ' line. The line height comes from what was actually drawn.
-            gedruckteGroesse = Me.Engine.DrawString(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+            gedruckteGroesse = Me.Engine.doPrintText(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
             dachZeilenHoehe = gedruckteGroesse.Height
             p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 
@@ -114,7 +114,7 @@ Partial Public Class PrintRangeZusammenfassung
         '   Gesamtanlage
         '-----------------------------------------
         textGroesse = Me.Engine.MeasureString(Me.Engine.GetText("Gesamtanlage"), m_fontsKey)
-        gedruckteGroesse = Me.Engine.DrawString(Me.Engine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+        gedruckteGroesse = Me.Engine.doPrintText(Me.Engine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
         dachZeilenHoehe = gedruckteGroesse.Height
         p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 
