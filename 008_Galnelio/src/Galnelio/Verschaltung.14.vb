@@ -26,7 +26,7 @@ Partial Public Class Verschaltung
         For anzAnschluesse As Integer = 1 To Me.Wechselrichter.AnzahlEingaenge
 
             Dim artikelModulverteiler As Artikel.Modulverteiler = Nothing
-            Dim artikelFreischalter As PVscout.Artikel.Freischalter = Nothing
+            Dim artikelFreischalter As Global.PVscout.Artikel.Freischalter = Nothing
 
             If Me.Freischalter IsNot Nothing Then
                 ' A disconnector from a previous attempt is dropped before the next input count is
@@ -47,7 +47,7 @@ Partial Public Class Verschaltung
                 ' short-circuit current at maximum temperature times strings per input.
                 artikelFreischalter = DirectCast(sucheFreischalter(Math.Round(p_anzPVModuleProString * Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False)), _
                                                                    Math.Round(anzStraengeProAnschluss * Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False)), _
-                                                                   anzStraengeProAnschluss, False, False), PVscout.Artikel.Freischalter)
+                                                                   anzStraengeProAnschluss, False, False), Global.PVscout.Artikel.Freischalter)
             End If
 
             If artikelFreischalter Is Nothing Then
@@ -91,10 +91,10 @@ Partial Public Class Verschaltung
                 Next
 
                 'Freischalter anschliessen?
-                Dim zusatzFreischalter As PVscout.Artikel.Freischalter
+                Dim zusatzFreischalter As Global.PVscout.Artikel.Freischalter
                 zusatzFreischalter = DirectCast(sucheFreischalter(Math.Round(Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString), _
                                                                   Math.Round(Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * anzStraengeProAnschluss), _
-                                                                  1, False, False), PVscout.Artikel.Freischalter)
+                                                                  1, False, False), Global.PVscout.Artikel.Freischalter)
 
                 ' The extra disconnector is added only if one was found and the inverter has none
                 ' of its own.
@@ -156,7 +156,7 @@ Partial Public Class Verschaltung
         For anzMV As Integer = 1 To Me.Wechselrichter.AnzahlEingaenge
 
             Dim modulverteilerYST As Artikel.Modulverteiler = Nothing
-            Dim freischalterYST As PVscout.Artikel.Freischalter = Nothing
+            Dim freischalterYST As Global.PVscout.Artikel.Freischalter = Nothing
 
             If Me.Freischalter IsNot Nothing Then
                 Me.Freischalter = Nothing

@@ -17,7 +17,7 @@ Partial Public Class Verschaltung
 
 #Region "Konstruktoren"
 
-    Public Sub New(ByVal p_PVModul As Artikel.PVModul, ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter, _
+    Public Sub New(ByVal p_PVModul As Artikel.PVModul, ByVal p_Wechselrichter As Global.PVscout.Artikel.Wechselrichter, _
                    ByVal p_LeistungsfaktorCosPhi_absolut As Decimal, _
                    Optional ByVal p_Abriegelung_Wechselrichter_Prozent As Double = 100)
 
@@ -58,7 +58,7 @@ Partial Public Class Verschaltung
     ''' <summary>
     ''' The cap has no default in this overload because it precedes the optional parameters.
     ''' </summary>
-    Public Sub New(ByVal p_PVModul As Artikel.PVModul, ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter, _
+    Public Sub New(ByVal p_PVModul As Artikel.PVModul, ByVal p_Wechselrichter As Global.PVscout.Artikel.Wechselrichter, _
        ByVal p_ModulverteilerStufe1 As Stufe.Modulverteiler, _
        ByVal p_ModulverteilerStufe2 As Stufe.Modulverteiler, _
        ByVal p_LeistungsfaktorCosPhi_absolut As Decimal, _
@@ -188,7 +188,7 @@ Partial Public Class Verschaltung
 
         End If
 
-        If PVscout.Artikel.Wechselrichter.Equals(objA.Wechselrichter, objB.Wechselrichter) Then
+        If Global.PVscout.Artikel.Wechselrichter.Equals(objA.Wechselrichter, objB.Wechselrichter) Then
 
         Else
             Return False
@@ -197,7 +197,7 @@ Partial Public Class Verschaltung
 
         ' Inverter cabling counts here but not in EqualsOhneVerkabelung. This line is what
         ' separates the two comparisons for the inverter.
-        If PVscout.Artikel.Wechselrichter.EqualsVerkabelung(objA.Wechselrichter, objB.Wechselrichter) Then
+        If Global.PVscout.Artikel.Wechselrichter.EqualsVerkabelung(objA.Wechselrichter, objB.Wechselrichter) Then
 
         Else
             Return False
@@ -339,7 +339,7 @@ Partial Public Class Verschaltung
 
         End If
 
-        If PVscout.Artikel.Wechselrichter.Equals(objA.Wechselrichter, objB.Wechselrichter) Then
+        If Global.PVscout.Artikel.Wechselrichter.Equals(objA.Wechselrichter, objB.Wechselrichter) Then
 
         Else
             Return False

@@ -67,7 +67,7 @@ Partial Public Class Verschaltung
         ' The new layout receives the same stage, module, inverter, cabling and terminal-list
         ' objects as this one, not copies of them, so changing a stage through either layout
         ' changes it for both.
-        Dim neueVerschaltung As New Verschaltung(aYStecker, DirectCast(Me.PVModul, PVModul), DirectCast(Me.Wechselrichter, PVscout.Artikel.Wechselrichter), CType(Me.EinspeisemgmZusatzartikel, Artikel.Artikel), aModulverteiler1, aModulverteiler2, Me.sindYSteckereVorhanden, Me.CosPhiWarnung, _
+        Dim neueVerschaltung As New Verschaltung(aYStecker, DirectCast(Me.PVModul, PVModul), DirectCast(Me.Wechselrichter, Global.PVscout.Artikel.Wechselrichter), CType(Me.EinspeisemgmZusatzartikel, Artikel.Artikel), aModulverteiler1, aModulverteiler2, Me.sindYSteckereVorhanden, Me.CosPhiWarnung, _
                                                aDCFreischalter, _
                                                aVerkabelung, _
                                                aReduzierungskasten, _
@@ -118,11 +118,11 @@ Partial Public Class Verschaltung
         End Set
     End Property
 
-    Public Property Wechselrichter() As PVscout.Artikel.Wechselrichter
+    Public Property Wechselrichter() As Global.PVscout.Artikel.Wechselrichter
         Get
             Return m_Wechselrichter
         End Get
-        Set(ByVal value As PVscout.Artikel.Wechselrichter)
+        Set(ByVal value As Global.PVscout.Artikel.Wechselrichter)
             m_Wechselrichter = value
         End Set
     End Property
@@ -144,6 +144,94 @@ Partial Public Class Verschaltung
             m_YSteckerStufe = value
         End Set
     End Property
+
+    ' The same fields under the names the calculating methods use.
+    Public Property Modul() As Artikel.PVModul
+        Get
+            Return m_PVModul
+        End Get
+        Set(ByVal value As Artikel.PVModul)
+            m_PVModul = value
+        End Set
+    End Property
+
+    Public Property Anschlussklemmenliste() As Anschlussklemmenliste
+        Get
+            Return m_arrAnschlussklemmen
+        End Get
+        Set(ByVal value As Anschlussklemmenliste)
+            m_arrAnschlussklemmen = value
+        End Set
+    End Property
+
+    Public Property YStecker() As Galnelio.Stufe.YStecker
+        Get
+            Return m_YSteckerStufe
+        End Get
+        Set(ByVal value As Galnelio.Stufe.YStecker)
+            m_YSteckerStufe = value
+        End Set
+    End Property
+
+    Public Property YSteckerStufe() As Galnelio.Stufe.YStecker
+        Get
+            Return m_YSteckerStufe
+        End Get
+        Set(ByVal value As Galnelio.Stufe.YStecker)
+            m_YSteckerStufe = value
+        End Set
+    End Property
+
+    Public Property YSteckerliste() As Galnelio.Stufe.YStecker
+        Get
+            Return m_YSteckerStufe
+        End Get
+        Set(ByVal value As Galnelio.Stufe.YStecker)
+            m_YSteckerStufe = value
+        End Set
+    End Property
+
+    Public Property Modulverteiler() As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe1
+        End Get
+        Set(ByVal value As Galnelio.Stufe.Modulverteiler)
+            m_ModulverteilerStufe1 = value
+        End Set
+    End Property
+
+    Public Property Freischalter() As Galnelio.Stufe.Freischalter
+        Get
+            Return m_DCFreischalterStufe
+        End Get
+        Set(ByVal value As Galnelio.Stufe.Freischalter)
+            m_DCFreischalterStufe = value
+        End Set
+    End Property
+
+    Public Property Freischalterliste() As Galnelio.Stufe.Freischalter
+        Get
+            Return m_DCFreischalterStufe
+        End Get
+        Set(ByVal value As Galnelio.Stufe.Freischalter)
+            m_DCFreischalterStufe = value
+        End Set
+    End Property
+
+    Public Function getWechselrichter() As Global.PVscout.Artikel.Wechselrichter
+        Return m_Wechselrichter
+    End Function
+
+    ''' <summary>
+    ''' A wiring holds one module type, so every MPP tracker carries the same module.
+    ''' </summary>
+    Public Function getPVModulAnMPPT(ByVal p_MPPIndex As Integer) As Artikel.PVModul
+        Return m_PVModul
+    End Function
+
+    Public Function Clone() As Object
+        Return Me.Copy()
+    End Function
 
     Public Property ModulverteilerStufe1() As Galnelio.Stufe.Modulverteiler
         Get

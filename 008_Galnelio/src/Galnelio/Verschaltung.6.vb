@@ -337,7 +337,7 @@ Partial Public Class Verschaltung
                     ' ModuleZugeteilt counts strings still to place, not modules.
                     ModuleZugeteilt = RestStrings
                     temp_verschaltung = New Verschaltung
-                    temp_verschaltung.Wechselrichter = DirectCast(p_Wechselrichter, PVscout.Artikel.Wechselrichter)
+                    temp_verschaltung.Wechselrichter = DirectCast(p_Wechselrichter, Global.PVscout.Artikel.Wechselrichter)
                     temp_verschaltung.PVModul = DirectCast(p_PVModul, Galnelio.Artikel.PVModul)
                     If temp_verschaltung.ArrAnschlussklemmen Is Nothing Then
                         temp_verschaltung.ArrAnschlussklemmen = New Anschlussklemmenliste

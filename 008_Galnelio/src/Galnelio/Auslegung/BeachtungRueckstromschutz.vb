@@ -197,7 +197,7 @@ Partial Public Class BeachtungRueckstromschutz
     Public Overrides Function ToString() As String
 
         ' The text is looked up on every call, not stored.
-        Return PVscout.Sprache.Sprache.GetText(m_TextKey)
+        Return Global.PVscout.Sprache.Sprache.GetText(m_TextKey)
 
     End Function
 
