@@ -343,7 +343,7 @@ Namespace Galnelio.Artikel
         ''' <summary>
         ''' Anschlussklemmen des MPP-Trackers p_IndexMPPTracker (0 für einen ungültigen Index).
         ''' </summary>
-        Public Function getAnzahlAnschlussklemmen(ByVal p_IndexMPPTracker As Integer) As Integer
+        Public Function getAnzahlAnschlussklemmen(ByVal p_IndexMPPTracker As Integer) As Integer Implements IWechselrichter.getAnzahlAnschlussklemmen
             If m_ListMPPTracker Is Nothing OrElse p_IndexMPPTracker < 0 OrElse p_IndexMPPTracker >= m_ListMPPTracker.Count OrElse m_ListMPPTracker(p_IndexMPPTracker) Is Nothing Then
                 Return 0
             End If

@@ -20,7 +20,7 @@ Namespace Galnelio.Auslegung
         ''' Filters wirings before they are stored. Returns False for a missing wiring, a missing
         ''' inverter, zero modules or a broken Tripower string rule.
         ''' </summary>
-        Protected Overrides Function addVerschaltung(ByVal p_ver As Verschaltung) As Boolean
+        Protected Overrides Function addVerschaltung(ByVal p_ver As Galnelio.Verschaltung) As Boolean
             If p_ver Is Nothing Then Return False
             If p_ver.Wechselrichter Is Nothing Then Return False
             ' Wirings without any modules are rejected before the brand rule is checked.
@@ -42,7 +42,7 @@ Namespace Galnelio.Auslegung
             Dim AnzahlSuchIterationen As Integer
             Dim AnzahlMoeglichkeiten As Integer
             Dim AnzahlAuslegungen As Integer
-            Dim Verschaltungen As List(Of Verschaltung)
+            Dim Verschaltungen As List(Of Galnelio.Verschaltung)
             Dim wr As Global.PVscout.Artikel.Wechselrichter
             Dim TechnischeGrenzen As TechnischeGrenzenScout
             Dim i As Integer
@@ -51,7 +51,7 @@ Namespace Galnelio.Auslegung
             AnzahlAuslegungen = 0
             AnzahlMoeglichkeiten = 0
             AnzahlSuchIterationen = 0
-            Verschaltungen = New List(Of Verschaltung)
+            Verschaltungen = New List(Of Galnelio.Verschaltung)
             For i = 0 To p_arrWechselrichter.Length - 1
                 wr = p_arrWechselrichter(i)
                 If wr IsNot Nothing Then

@@ -197,7 +197,7 @@ Public Class TechnischeGrenzenScout
     ''' <param name="p_anzStringsParallel"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function checkAlleTechnischenGrenzenEingehalten(ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, p_PVModul As IPVModul, ByVal p_Verschaltung As Verschaltung, ByVal p_anzStringsParallel As Integer) As Boolean
+    Public Shared Function checkAlleTechnischenGrenzenEingehalten(ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, p_PVModul As IPVModul, ByVal p_Verschaltung As Galnelio.Verschaltung, ByVal p_anzStringsParallel As Integer) As Boolean
 
         Dim AC As Boolean
         Dim DC As Boolean
@@ -235,7 +235,7 @@ Public Class TechnischeGrenzenScout
     ''' <param name="p_Verschaltung"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function BeimSMATripowerDer2MPPBeschalten(ByVal p_Verschaltung As Verschaltung) As Boolean
+    Public Shared Function BeimSMATripowerDer2MPPBeschalten(ByVal p_Verschaltung As Galnelio.Verschaltung) As Boolean
 
         If p_Verschaltung IsNot Nothing Then
             If p_Verschaltung.Wechselrichter IsNot Nothing Then
@@ -274,7 +274,7 @@ Public Class TechnischeGrenzenScout
     ''' <param name="p_Verschaltung"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function MaximaleLeistungJeEingangBeachtet(ByVal p_MaximaleLeistungJeEingangBeachten As Boolean, ByVal p_MaximalesAuslegungsverhaeltnis_prozent As Decimal, p_PVModul As IPVModul, ByVal p_Verschaltung As Verschaltung) As Boolean
+    Public Shared Function MaximaleLeistungJeEingangBeachtet(ByVal p_MaximaleLeistungJeEingangBeachten As Boolean, ByVal p_MaximalesAuslegungsverhaeltnis_prozent As Decimal, p_PVModul As IPVModul, ByVal p_Verschaltung As Galnelio.Verschaltung) As Boolean
         Dim i As Integer
         Dim l_MPPTracker As MPPTracker
 
@@ -317,7 +317,7 @@ Public Class TechnischeGrenzenScout
     ''' <param name="p_Verschaltung"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function MaximalerStromJeEingangBeachtet(ByVal p_PVModulImpp_A As Decimal, p_PVModul As IPVModul, ByVal p_Verschaltung As Verschaltung) As Boolean
+    Public Shared Function MaximalerStromJeEingangBeachtet(ByVal p_PVModulImpp_A As Decimal, p_PVModul As IPVModul, ByVal p_Verschaltung As Galnelio.Verschaltung) As Boolean
         Dim i As Integer
 
         If p_PVModul IsNot Nothing Then

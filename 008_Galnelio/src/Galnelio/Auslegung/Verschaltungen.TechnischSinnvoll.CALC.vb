@@ -28,7 +28,7 @@ Public Class VerschaltungenTechnischSinnvoll
     Protected Shared c_AlleMPPTrackerGleichBeschalten As Boolean = c_ErsterUndZweiterMPPTrackerGleichBeschalten And c_ZweiterUndDritterMPPTrackerGleichBeschalten
     Protected Shared c_MinimaleAnzahlTrefferUmAuchMitModulverteilernZuVerschalten As Integer = 0
 
-    Protected m_listVerschaltungenTechnischSinnvoll As List(Of Verschaltung)
+    Protected m_listVerschaltungenTechnischSinnvoll As List(Of Galnelio.Verschaltung)
     Protected m_minAuslegung_prozent As Decimal
     Protected m_maxAuslegung_prozent As Decimal
     Protected m_Einstrahlung_W_pro_qm As Decimal
@@ -64,7 +64,7 @@ Public Class VerschaltungenTechnischSinnvoll
     ''' the inclusive band. With the constructor defaults, 80 and 110 pass while 79.9 and 110.1 do
     ''' not. The result of Copy is stored, not p_ver.
     ''' </summary>
-    Protected Overridable Function addVerschaltung(ByVal p_ver As Verschaltung) As Boolean
+    Protected Overridable Function addVerschaltung(ByVal p_ver As Galnelio.Verschaltung) As Boolean
         If p_ver Is Nothing Then
             Return False
         End If
@@ -75,7 +75,7 @@ Public Class VerschaltungenTechnischSinnvoll
         ' list exists even if every wiring is rejected, and getHashTable then returns an empty
         ' table instead of Nothing.
         If m_listVerschaltungenTechnischSinnvoll Is Nothing Then
-            m_listVerschaltungenTechnischSinnvoll = New List(Of Verschaltung)
+            m_listVerschaltungenTechnischSinnvoll = New List(Of Galnelio.Verschaltung)
         End If
         If p_ver.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent < m_minAuslegung_prozent Then
             Return False
@@ -84,7 +84,7 @@ Public Class VerschaltungenTechnischSinnvoll
             Return False
         End If
 
-        m_listVerschaltungenTechnischSinnvoll.Add(CType(p_ver.Copy, Verschaltung))
+        m_listVerschaltungenTechnischSinnvoll.Add(CType(p_ver.Copy, Galnelio.Verschaltung))
         Return True
     End Function
 
@@ -92,14 +92,14 @@ Public Class VerschaltungenTechnischSinnvoll
     ''' Returns how many entries were accepted, or 0 for Nothing or an empty list; rejected entries
     ''' are skipped silently.
     ''' </summary>
-    Protected Function addVerschaltung(ByVal p_lst As List(Of Verschaltung)) As Integer
+    Protected Function addVerschaltung(ByVal p_lst As List(Of Galnelio.Verschaltung)) As Integer
         Dim ret As Integer = 0
 
         If p_lst Is Nothing OrElse p_lst.Count <= 0 Then
             Return ret
         End If
 
-        For Each ver As Verschaltung In p_lst
+        For Each ver As Galnelio.Verschaltung In p_lst
             If addVerschaltung(ver) Then
                 ret += 1
             End If
@@ -118,12 +118,12 @@ Public Class VerschaltungenTechnischSinnvoll
                                 ByVal p_position As Integer, _
                                 ByVal p_MaxPosition As Integer, _
                                 ByRef p_htab As Hashtable, _
-                                ByVal p_ver As Verschaltung)
+                                ByVal p_ver As Galnelio.Verschaltung)
 
         Dim v As Integer
         Dim KeyString As String
 
-        Dim verGespeichert As Verschaltung
+        Dim verGespeichert As Galnelio.Verschaltung
 
         If p_htab Is Nothing Then
             p_htab = New Hashtable
@@ -150,7 +150,7 @@ Public Class VerschaltungenTechnischSinnvoll
         If Not p_htab.ContainsKey(KeyString) Then
             p_htab.Add(KeyString, p_ver.Copy)
         Else
-            verGespeichert = TryCast(p_htab.Item(KeyString), Verschaltung)
+            verGespeichert = TryCast(p_htab.Item(KeyString), Galnelio.Verschaltung)
 
             If verGespeichert IsNot Nothing Then
                 ' When the stored wiring has exactly the wished module count, it is pushed one
@@ -177,7 +177,7 @@ Public Class VerschaltungenTechnischSinnvoll
                     End If
                     p_htab(KeyString) = p_ver.Copy
                 ElseIf p_position < p_MaxPosition Then
-                    fillHashtable(p_WunschAnzahlPVModule, p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, CType(p_ver.Copy, Verschaltung))
+                    fillHashtable(p_WunschAnzahlPVModule, p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, CType(p_ver.Copy, Galnelio.Verschaltung))
                 End If
             End If
         End If
@@ -201,7 +201,7 @@ Public Class VerschaltungenTechnischSinnvoll
         Dim k As Integer
         Dim tnAnzahlPvModule As Integer
         Dim tnAnzahlStraenge As Integer
-        Dim v As Verschaltung
+        Dim v As Galnelio.Verschaltung
 
         If m_listVerschaltungenTechnischSinnvoll Is Nothing Then
             Return Nothing
@@ -288,7 +288,7 @@ Public Class VerschaltungenTechnischSinnvoll
     ''' Returns the live list, not a copy, so changes made by the caller or by getHashTable show up
     ''' on both sides.
     ''' </summary>
-    Public Function getListVerschaltungenTechnischSinnvoll() As List(Of Verschaltung)
+    Public Function getListVerschaltungenTechnischSinnvoll() As List(Of Galnelio.Verschaltung)
         Return m_listVerschaltungenTechnischSinnvoll
     End Function
 
@@ -305,12 +305,12 @@ Public Class VerschaltungenTechnischSinnvoll
         'Fall Sonderfall EEG:
         If ModPVscout.g_projekt.FilterWechselrichter.Einspeiseregelung = Einspeiseregelung.EINSPEISEMANAGEMENT Then
 
-            If ACAnschlussplan.EinspeiseManagementNachEEG.Instance.IstEinspeiseManagementNachEEGMoeglich(DirectCast(p_Verschaltung, Verschaltung).Wechselrichter.Artikelnummer, DirectCast(p_Verschaltung, Verschaltung).calcGesamtPVLeistung_W) Then
+            If ACAnschlussplan.EinspeiseManagementNachEEG.Instance.IstEinspeiseManagementNachEEGMoeglich(DirectCast(p_Verschaltung, Galnelio.Verschaltung).Wechselrichter.Artikelnummer, DirectCast(p_Verschaltung, Galnelio.Verschaltung).calcGesamtPVLeistung_W) Then
 
-                Dim z = ACAnschlussplan.EinspeiseManagementNachEEG.Instance.GetZubehoerArtikelFuerDasEinspeiseManagementNachEEG(DirectCast(p_Verschaltung, Verschaltung).Wechselrichter.Artikelnummer, DirectCast(p_Verschaltung, Verschaltung).calcGesamtPVLeistung_W)
+                Dim z = ACAnschlussplan.EinspeiseManagementNachEEG.Instance.GetZubehoerArtikelFuerDasEinspeiseManagementNachEEG(DirectCast(p_Verschaltung, Galnelio.Verschaltung).Wechselrichter.Artikelnummer, DirectCast(p_Verschaltung, Galnelio.Verschaltung).calcGesamtPVLeistung_W)
 
                 If Not z Is Nothing Then
-                    DirectCast(p_Verschaltung, Verschaltung).EinspeisemgmZusatzartikel = z
+                    DirectCast(p_Verschaltung, Galnelio.Verschaltung).EinspeisemgmZusatzartikel = z
                 End If
             End If
         End If
@@ -322,11 +322,11 @@ Public Class VerschaltungenTechnischSinnvoll
                                   ByVal p_PVModul As IPVModul, _
                                   ByRef p_Wechselrichter As IWechselrichter, _
                                   ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, _
-                                  ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                  ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         ' Tracker 0 only gets non-empty blocks, so every result has at least minAnzStrings
         ' strings.
-        Dim ret As New List(Of Verschaltung)
+        Dim ret As New List(Of Galnelio.Verschaltung)
 
         Dim Isc_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIsc_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
@@ -362,9 +362,9 @@ Public Class VerschaltungenTechnischSinnvoll
             If AnzahlModuleMpp1 >= p_TechnischeGrenzen.minAnzModuleAmWechselrichter AndAlso AnzahlModuleMpp1 <= p_TechnischeGrenzen.maxAnzModuleAmWechselrichter _
                         AndAlso AnzahlModuleMpp1 <= p_AnzPVModule Then
 
-                Dim tver As New Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
+                Dim tver As New Galnelio.Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
 
-                tver.ArrAnschlussklemmen = New Datentypen.Anschlussklemmenliste
+                tver.ArrAnschlussklemmen = New Global.Datentypen.Anschlussklemmenliste
 
                 ' The limit check below gets strings per tracker rounded up over the inverter's
                 ' tracker count, as in the multi-tracker variants.
@@ -376,7 +376,7 @@ Public Class VerschaltungenTechnischSinnvoll
                 '=========================================================
 
                 If TechnischeGrenzenScout.checkAlleTechnischenGrenzenEingehalten(p_TechnischeGrenzen, p_PVModul, tver, CInt(Math.Ceiling(CDbl(tver.berechneAnzahlStraenge) / CDbl(tver.Wechselrichter.AnzahlMppTracker)))) Then
-                    ret.Add(CType(tver.Copy, Verschaltung))
+                    ret.Add(CType(tver.Copy, Galnelio.Verschaltung))
                 End If
 
             End If
@@ -393,7 +393,7 @@ Public Class VerschaltungenTechnischSinnvoll
                                       ByVal p_PVModul As IPVModul, _
                                       ByRef p_Wechselrichter As IWechselrichter, _
                                       ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, _
-                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         ' Delegates with the per-tracker minimum check off and both reductions 0.
         Return calcVerschaltungenOhneZubehoerMit2MPPTrackern(p_AnzPVModule, p_PVModul, p_Wechselrichter, p_TechnischeGrenzen, False, 0, 0, p_LeistungsfaktorCosPhi_absolut)
@@ -405,7 +405,7 @@ Public Class VerschaltungenTechnischSinnvoll
                                       ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal, _
-                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         Return calcVerschaltungenOhneZubehoerMit2MPPTrackern(p_AnzPVModule, p_PVModul, p_Wechselrichter, p_TechnischeGrenzen, False, p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent, p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent, p_LeistungsfaktorCosPhi_absolut)
     End Function
@@ -417,9 +417,9 @@ Public Class VerschaltungenTechnischSinnvoll
                                       ByVal p_CheckMinLeistungsVerhaeltnisJeMppTracker As Boolean, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal, _
-                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
-        Dim ret As New List(Of Verschaltung)
+        Dim ret As New List(Of Galnelio.Verschaltung)
 
         Dim Isc_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIsc_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
@@ -504,9 +504,9 @@ Public Class VerschaltungenTechnischSinnvoll
                 If tAnzahlModuleAmWechselrichter >= p_TechnischeGrenzen.minAnzModuleAmWechselrichter AndAlso tAnzahlModuleAmWechselrichter <= p_TechnischeGrenzen.maxAnzModuleAmWechselrichter _
                             AndAlso tAnzahlModuleAmWechselrichter <= p_AnzPVModule Then
 
-                    Dim tver As New Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
+                    Dim tver As New Galnelio.Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
 
-                    tver.ArrAnschlussklemmen = New Datentypen.Anschlussklemmenliste
+                    tver.ArrAnschlussklemmen = New Global.Datentypen.Anschlussklemmenliste
                     ' The limit check below gets strings per tracker rounded up over the
                     ' inverter's tracker count: 5 strings on a 2-tracker inverter give
                     ' Ceiling(2.5) = 3.
@@ -519,7 +519,7 @@ Public Class VerschaltungenTechnischSinnvoll
                     '=========================================================
 
                     If TechnischeGrenzenScout.checkAlleTechnischenGrenzenEingehalten(p_TechnischeGrenzen, p_PVModul, tver, CInt(Math.Ceiling(CDbl(tver.berechneAnzahlStraenge) / CDbl(tver.Wechselrichter.AnzahlMppTracker)))) Then
-                        ret.Add(CType(tver.Copy, Verschaltung))
+                        ret.Add(CType(tver.Copy, Galnelio.Verschaltung))
                     End If
 
                 End If
@@ -543,12 +543,12 @@ Public Class VerschaltungenTechnischSinnvoll
                                             ByVal p_CheckMinLeistungsVerhaeltnisJeMppTracker As Boolean, _
                                             ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                             ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal _
-                                                                ) As List(Of Verschaltung)
+                                                                ) As List(Of Galnelio.Verschaltung)
 
         ' The same block goes on both trackers, so totals are always even: 2 strings of 10 give 40
         ' modules. Only tracker 0's string and terminal limits bound the blocks; tracker 1's are
         ' not applied while enumerating.
-        Dim ret As New List(Of Verschaltung)
+        Dim ret As New List(Of Galnelio.Verschaltung)
 
         Dim Isc_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIsc_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
@@ -605,16 +605,16 @@ Public Class VerschaltungenTechnischSinnvoll
             If tAnzahlModuleAmWechselrichter >= p_TechnischeGrenzen.minAnzModuleAmWechselrichter AndAlso tAnzahlModuleAmWechselrichter <= p_TechnischeGrenzen.maxAnzModuleAmWechselrichter _
                     AndAlso tAnzahlModuleAmWechselrichter <= p_AnzPVModule Then
 
-                Dim tver As New Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
+                Dim tver As New Galnelio.Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
 
-                tver.ArrAnschlussklemmen = New Datentypen.Anschlussklemmenliste
+                tver.ArrAnschlussklemmen = New Global.Datentypen.Anschlussklemmenliste
 
                 tver.setStringBlockZuKlemmenDesMppTracker(0, sb1.AnzahlStrings, sb1.AnzahlModuleProString)
 
                 tver.setStringBlockZuKlemmenDesMppTracker(1, sb1.AnzahlStrings, sb1.AnzahlModuleProString)
 
                 If TechnischeGrenzenScout.checkAlleTechnischenGrenzenEingehalten(p_TechnischeGrenzen, p_PVModul, tver, CInt(Math.Ceiling(CDbl(tver.berechneAnzahlStraenge) / CDbl(tver.Wechselrichter.AnzahlMppTracker)))) Then
-                    ret.Add(CType(tver.Copy, Verschaltung))
+                    ret.Add(CType(tver.Copy, Galnelio.Verschaltung))
                 End If
 
             End If
@@ -631,7 +631,7 @@ Public Class VerschaltungenTechnischSinnvoll
                                    ByVal p_PVModul As IPVModul, _
                                    ByRef p_Wechselrichter As IWechselrichter, _
                                    ByVal p_TechnischeGrenzen As TechnischeGrenzenScout, _
-                                   ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                   ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         ' Delegates with the per-tracker minimum check off and all reductions 0.
         Return calcVerschaltungenOhneZubehoerMit3MPPTrackern(p_AnzPVModule, p_PVModul, p_Wechselrichter, p_TechnischeGrenzen, False, 0, 0, 0, p_LeistungsfaktorCosPhi_absolut)
@@ -644,7 +644,7 @@ Public Class VerschaltungenTechnischSinnvoll
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal, _
                                       ByVal p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent As Decimal, _
-                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                      ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         Return calcVerschaltungenOhneZubehoerMit3MPPTrackern(p_AnzPVModule, p_PVModul, p_Wechselrichter, p_TechnischeGrenzen, False, p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent, p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent, p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent, p_LeistungsfaktorCosPhi_absolut)
     End Function
@@ -657,11 +657,11 @@ Public Class VerschaltungenTechnischSinnvoll
                                        ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                        ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal, _
                                        ByVal p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent As Decimal, _
-                                       ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                       ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
         ' Trackers 1 and 2 can stay empty; tracker 0 cannot. All combinations are tried: 10 × 11 ×
         ' 11 blocks give 1210 candidates before filtering.
-        Dim ret As New List(Of Verschaltung)
+        Dim ret As New List(Of Galnelio.Verschaltung)
 
         Dim Isc_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIsc_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
@@ -764,16 +764,16 @@ Public Class VerschaltungenTechnischSinnvoll
                     If tAnzahlModuleAmWechselrichter >= p_TechnischeGrenzen.minAnzModuleAmWechselrichter AndAlso tAnzahlModuleAmWechselrichter <= p_TechnischeGrenzen.maxAnzModuleAmWechselrichter _
                                 AndAlso tAnzahlModuleAmWechselrichter <= p_AnzPVModule Then
 
-                        Dim tver As New Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
+                        Dim tver As New Galnelio.Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
 
-                        tver.ArrAnschlussklemmen = New Datentypen.Anschlussklemmenliste
+                        tver.ArrAnschlussklemmen = New Global.Datentypen.Anschlussklemmenliste
 
                         tver.setStringBlockZuKlemmenDesMppTracker(0, sb1.AnzahlStrings, sb1.AnzahlModuleProString)
                         tver.setStringBlockZuKlemmenDesMppTracker(1, sb2.AnzahlStrings, sb2.AnzahlModuleProString)
                         tver.setStringBlockZuKlemmenDesMppTracker(2, sb3.AnzahlStrings, sb3.AnzahlModuleProString)
 
                         If TechnischeGrenzenScout.checkAlleTechnischenGrenzenEingehalten(p_TechnischeGrenzen, p_PVModul, tver, CInt(Math.Ceiling(CDbl(tver.berechneAnzahlStraenge) / CDbl(tver.Wechselrichter.AnzahlMppTracker)))) Then
-                            ret.Add(CType(tver.Copy, Verschaltung))
+                            ret.Add(CType(tver.Copy, Galnelio.Verschaltung))
                         End If
 
                     End If
@@ -795,12 +795,12 @@ Public Class VerschaltungenTechnischSinnvoll
                                    ByVal p_ReduzierungMinimaleLeistungJeMPPTracker1_prozent As Decimal, _
                                    ByVal p_ReduzierungMinimaleLeistungJeMPPTracker2_prozent As Decimal, _
                                    ByVal p_ReduzierungMinimaleLeistungJeMPPTracker3_prozent As Decimal, _
-                                   ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Verschaltung)
+                                   ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As List(Of Galnelio.Verschaltung)
 
 
         ' The same block goes on all three trackers, so the total is three times the block: 2
         ' strings of 9 give 54 modules. Only tracker 0's limits bound the enumeration.
-        Dim ret As New List(Of Verschaltung)
+        Dim ret As New List(Of Galnelio.Verschaltung)
 
         Dim Isc_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIsc_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
         Dim Impp_A_max_temperatur_grad_sac_Double As Decimal = p_PVModul.getIMpp_A(p_TechnischeGrenzen.maxTemperatur_grad, p_TechnischeGrenzen.Einstrahlung_W_pro_qm)
@@ -862,16 +862,16 @@ Public Class VerschaltungenTechnischSinnvoll
             If tAnzahlModuleAmWechselrichter >= p_TechnischeGrenzen.minAnzModuleAmWechselrichter AndAlso tAnzahlModuleAmWechselrichter <= p_TechnischeGrenzen.maxAnzModuleAmWechselrichter _
                         AndAlso tAnzahlModuleAmWechselrichter <= p_AnzPVModule Then
 
-                Dim tver As New Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
+                Dim tver As New Galnelio.Verschaltung(p_PVModul, p_Wechselrichter, p_LeistungsfaktorCosPhi_absolut, 100)
 
-                tver.ArrAnschlussklemmen = New Datentypen.Anschlussklemmenliste
+                tver.ArrAnschlussklemmen = New Global.Datentypen.Anschlussklemmenliste
 
                 tver.setStringBlockZuKlemmenDesMppTracker(0, sb3.AnzahlStrings, sb3.AnzahlModuleProString)
                 tver.setStringBlockZuKlemmenDesMppTracker(1, sb3.AnzahlStrings, sb3.AnzahlModuleProString)
                 tver.setStringBlockZuKlemmenDesMppTracker(2, sb3.AnzahlStrings, sb3.AnzahlModuleProString)
 
                 If TechnischeGrenzenScout.checkAlleTechnischenGrenzenEingehalten(p_TechnischeGrenzen, p_PVModul, tver, CInt(Math.Ceiling(CDbl(tver.berechneAnzahlStraenge) / CDbl(tver.Wechselrichter.AnzahlMppTracker)))) Then
-                    ret.Add(CType(tver.Copy, Verschaltung))
+                    ret.Add(CType(tver.Copy, Galnelio.Verschaltung))
                 End If
 
             End If

@@ -16,6 +16,7 @@ Namespace Galnelio.Interface.Elektrik
         Function getIdcMax_A(Optional ByVal p_IndexMPPTracker As Integer = -1) As Decimal
         Function getPdcMax_W(ByVal p_LeistungsfaktorCosPhi_absolut As Decimal) As Decimal
         Function getAnzahlAnschlussklemmen() As Integer
+        Function getAnzahlAnschlussklemmen(ByVal p_IndexMPPTracker As Integer) As Integer
     End Interface
 
 End Namespace
