@@ -868,10 +868,14 @@ Partial Public Class RoofElemente
         Return System.Math.Min(p_Laenge_cm * Me.ScaleFactor, p_Verfuegbar_px)
     End Function
 
+    ''' <summary>Nach einer Aenderung am Dach: Schatten von Objekten, die es nicht mehr gibt, entfallen.</summary>
     Public Sub SchattenBerechnen(ByVal p1 As Object)
+        Me.clearUeberfluessigenSchatten()
     End Sub
 
+    ''' <summary>Zeichnet die Schatten mit der Zeichenflaeche neu.</summary>
     Public Sub SchattenZeichnen(ByVal p1 As Object)
+        Me.Invalidate()
     End Sub
 
     Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
@@ -1027,10 +1031,21 @@ Partial Public Class RoofElemente
     Public Sub UpdateStrangVerschaltung()
     End Sub
 
-    Public Sub UpdateVerschattungPVModul(ByVal p1 As Object)
+    ''' <summary>Ein Modul der Reihe wurde geloescht: der Schatten, den die Reihe wirft, gilt nicht mehr.</summary>
+    Public Sub UpdateVerschattungPVModul(ByVal p_ShadyID As String)
+        Me.clearSchatten(p_ShadyID)
     End Sub
 
-    Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
+    ''' <summary>
+    ''' Die Modulreihe wurde verschoben: ihr Schatten gilt nicht mehr. Ohne Reihe (nach dem
+    ''' Platzieren) entfallen die Schatten von Objekten, die es nicht mehr gibt.
+    ''' </summary>
+    Public Sub UpdateVerschattung(Optional ByVal p_ShadyID As String = Nothing)
+        If p_ShadyID Is Nothing Then
+            Me.clearUeberfluessigenSchatten()
+        Else
+            Me.clearSchatten(p_ShadyID)
+        End If
     End Sub
 
 

@@ -220,7 +220,26 @@ Partial Public Class UserRoofComplete
 
 
 
-    Public Property Verschattung As Object
+    ''' <summary>Zustand der Verschattungsanzeige des Daches.</summary>
+    Public Class VerschattungsAnzeige
+        Private ReadOnly m_Dach As UserRoofComplete
+        Public Sub New(ByVal p_Dach As UserRoofComplete)
+            m_Dach = p_Dach
+        End Sub
+        ''' <summary>True, solange die Zeichenflaeche Schatten zeigt.</summary>
+        Public ReadOnly Property Aktiv As Boolean
+            Get
+                Dim schatten As List(Of Data.Shadow) = m_Dach.RoofElemente1.getSchatten()
+                Return schatten IsNot Nothing AndAlso schatten.Count > 0
+            End Get
+        End Property
+    End Class
+
+    Public ReadOnly Property Verschattung As VerschattungsAnzeige
+        Get
+            Return New VerschattungsAnzeige(Me)
+        End Get
+    End Property
 
     Public Property Verschiebung As PointF
 
