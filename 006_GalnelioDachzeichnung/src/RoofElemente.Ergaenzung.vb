@@ -1077,7 +1077,12 @@ Partial Public Class RoofElemente
         Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(minus.X, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    ''' <summary>
+    ''' Dosen in einer Spalte mit Abstand, Modul am linken Rand der Einspeisung oder an einem
+    ''' Bogenkabel: Bogen links am Modul vorbei vom Minus- zum Pluspol.
+    ''' </summary>
+    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicherStrang As Boolean, ByVal p_Abstand As Decimal, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.VerbindungZwischenMinusUndPlusPolAlsBogenLinksrumErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
     ''' <summary>Dosen in einer Spalte mit Abstand: senkrechte Linie vom Minus- zum Pluspol.</summary>
@@ -1085,7 +1090,16 @@ Partial Public Class RoofElemente
         Me.VerbindungZwischenMinusUndPlusPolAlsSenkrechteLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
+    ''' <summary>
+    ''' Letztes Modul einer Reihe zur Einspeisung: liegen die Anschluesse auf derselben Seite, gerade
+    ''' vom Minus- zum Pluspol, sonst ueber die Mitte zwischen beiden Polen.
+    ''' </summary>
+    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicheSeite As Boolean, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        If p_istGleicheSeite Then
+            Me.VerbindungZwischenMinusUndPlusPolAlsGeradeLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
+        Else
+            Me.VerbindungZurMitteErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
+        End If
     End Sub
 
 
@@ -1094,7 +1108,23 @@ Partial Public Class RoofElemente
         Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {p_AnschlussDoseModul1.Loetpunkt_Minus1, p_AnschlussDoseModul2.Loetpunkt_Plus1}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
+    ''' <summary>
+    ''' Dosen, die weder in einer Reihe noch nah beieinander liegen: das Kabel laeuft ueber das
+    ''' Modul. Hochkant vom Minuspol senkrecht auf die halbe Hoehe zwischen beiden Polen, dort
+    ''' waagrecht und senkrecht zum Pluspol; quer entsprechend ueber die halbe Breite.
+    ''' </summary>
+    Public Sub VerbindungUeberModulErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_Modul1 As Controls.PVModul, ByVal p_Modul2 As Controls.PVModul, ByVal p_istGleich As Boolean, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels, ByVal p_Hochkant As Boolean)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Dim punkte As List(Of PointF)
+        If p_Hochkant Then
+            Dim mitteY As Single = (minus.Y + plus.Y) / 2.0F
+            punkte = New List(Of PointF) From {minus, New PointF(minus.X, mitteY), New PointF(plus.X, mitteY), plus}
+        Else
+            Dim mitteX As Single = (minus.X + plus.X) / 2.0F
+            punkte = New List(Of PointF) From {minus, New PointF(mitteX, minus.Y), New PointF(mitteX, plus.Y), plus}
+        End If
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, punkte, p_AnlegeArtDesKabels)
     End Sub
 
 

@@ -36,6 +36,11 @@ Public Class KabelTest
             zeichnung.VerbindungGespiegeltesLErzeugen(dose1, dose2, enumAnlegeArtDesKabels.Automatisch)
             Assert.Equal(New PointF() {New PointF(100, 50), New PointF(300, 50), New PointF(300, 200)}, zeichnung.listeKabel(1).listeVerlaufKabel.ToArray())
             Assert.Equal(2, zeichnung.listeKabel.Count)
+
+            ' Portrait modules far apart: the cable runs over the module at half height between
+            ' the poles, (50 + 200) / 2 = 125.
+            zeichnung.VerbindungUeberModulErzeugen(dose1, dose2, Nothing, Nothing, True, enumAnlegeArtDesKabels.Automatisch, True)
+            Assert.Equal(New PointF() {New PointF(100, 50), New PointF(100, 125), New PointF(300, 125), New PointF(300, 200)}, zeichnung.listeKabel(2).listeVerlaufKabel.ToArray())
         End Using
     End Sub
 
