@@ -59,7 +59,7 @@ Partial Public Class RoofElemente
 				datenDachzeichnung.Dachtyp = parentRoof.roofType
 				datenDachzeichnung.DachzeichnungBreite = Me.Width
 				datenDachzeichnung.DachzeichnungHoehe = Me.Height
-				datenDachzeichnung.Dacheindeckung = parentRoof.roofCovering
+				datenDachzeichnung.Dacheindeckung = parentRoof.Dacheindeckung
 				datenDachzeichnung.ProjektID = parentRoof.ProjektID
 				datenDachzeichnung.Sparrenabstand = parentRoof.Sparrenabstand
 				datenDachzeichnung.Lattenabstand = parentRoof.Lattenabstand

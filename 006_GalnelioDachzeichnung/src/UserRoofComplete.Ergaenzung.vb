@@ -369,8 +369,6 @@ Partial Public Class UserRoofComplete
     Public Property relationToInner As Object
 
 
-    Public Property roofCovering As Object
-
     Public Property roofPerspektive As Object
 
     Public Property roofRotation As Object

@@ -21,6 +21,7 @@ Public Class UserRoofCompleteTest
                 New RoofPoint(1, "", New PointF(10000, 0)),
                 New RoofPoint(2, "", New PointF(10000, 6000)),
                 New RoofPoint(3, "", New PointF(0, 6000))}
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ
             dach.DatenZeichnung = daten
             dach.importDatenAusDatenDachzeichnung(daten)
 
@@ -61,6 +62,8 @@ Public Class UserRoofCompleteTest
                 Assert.Equal(gespeichert.ListeDachEckpunkte(i).DirektePosition_mm, gelesen.ListeDachEckpunkte(i).DirektePosition_mm)
             Next
             Assert.Equal(6, gelesen.ListePVModule.Count)
+            ' The roof covering of the drawing's data is saved with it.
+            Assert.Equal(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ.TextKey, gelesen.Dacheindeckung.TextKey)
             For i As Integer = 0 To 5
                 Assert.Equal(gespeichert.ListePVModule(i).Position_m, gelesen.ListePVModule(i).Position_m)
             Next
