@@ -35,7 +35,7 @@ Partial Public Class RoofElemente
             ' Example: corners (1.2, 0.5) and (3.0, 0.8) give x = 120 and y = Origin_cm.Y - 80,
             ' since metres become cm and Y is measured down from the origin. The stored size is
             ' divided by 10.
-            m_ListeSchienen.Add(New Rail(New PointF(CSng(tmpLetzteKoordinatx * 100), Me.Origin_cm.Y - CSng(tmpLetzteKoordinaty * 100)), Me.scaleFactor / parentRoof.verz_x, Me, New SizeF(SchieneXMLDaten.Size.Width / 10, SchieneXMLDaten.Size.Height / 10), SchieneXMLDaten.ModulfeldIDList, SchieneXMLDaten.SchienenPosition))
+            m_ListeSchienen.Add(New Rail(New PointF(CSng(tmpLetzteKoordinatx * 100), Me.Origin_cm.Y - CSng(tmpLetzteKoordinaty * 100)), Me.scaleFactor / parentRoof.ScaleFactor, Me, New SizeF(SchieneXMLDaten.Size.Width / 10, SchieneXMLDaten.Size.Height / 10), SchieneXMLDaten.ModulfeldIDList, SchieneXMLDaten.SchienenPosition))
             ' Count - 1 is the rail just added, so it keeps its saved id and selection.
             m_ListeSchienen(m_ListeSchienen.Count - 1).SetiId(tmpId)
             m_ListeSchienen(m_ListeSchienen.Count - 1).SetIsSelected(tmpSelected)
@@ -119,7 +119,7 @@ Partial Public Class RoofElemente
             projektionPfad = New Drawing2D.GraphicsPath(Drawing2D.FillMode.Winding)
 
             For Each DosenDaten As Data.AnschlussDosePVModul In p_DatenDachzeichnung.ListeAnschlussDosenPVModul
-                maxWidth = CDec(Me.scaleFactor / parentRoof.verz_x)
+                maxWidth = CDec(Me.scaleFactor / parentRoof.ScaleFactor)
 
                 ' A square box counts as not fitting, because only taller-than-wide gives True.
                 If DosenDaten.Size.Height > DosenDaten.Size.Width Then
@@ -204,8 +204,8 @@ Partial Public Class RoofElemente
 
                     Dim neuesKabel As New Kabel(_kabeldaten.GetiId, _kabeldaten.listeVerlaufKabel_mm, Me, _kabeldaten.KabelTyp, _kabeldaten.GestecktVon)
 
-                    neuesKabel.SetDrawScale(Me.scaleFactor / Me.parentRoof.verz_x,
-                                       Me.scaleFactor / Me.parentRoof.verz_x,
+                    neuesKabel.SetDrawScale(Me.scaleFactor / Me.parentRoof.ScaleFactor,
+                                       Me.scaleFactor / Me.parentRoof.ScaleFactor,
                                        Me.cm_breite_wiederholung,
                                        Me.cm_hoehe_wiederholung)
 

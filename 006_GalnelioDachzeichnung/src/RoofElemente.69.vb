@@ -320,7 +320,7 @@ Partial Public Class RoofElemente
             Me.AktualisiereRegionen()
 
             ' Bei Aufständerung die Abstände vorne und hinten berücksichtigen
-            If parentRoof.ModulMontage = GeneratorMontage.AUFSTAENDERUNG Then
+            If parentRoof.GeneratorMontage = GeneratorMontage.AUFSTAENDERUNG Then
                 ' The front gap always lies on the lower side and the back gap on the upper side.
                 ' When walking upward from the bottom, the start moves up by the front gap. When
                 ' walking downward, the start moves down by the back gap.

@@ -75,13 +75,13 @@ Partial Public Class RoofElemente
         End If
 
         ' The offset is half the cable width plus the drawing origin. The scale is this
-        ' panel's factor divided by parentRoof.relationToInner.
+        ' panel's factor divided by parentRoof.ScaleFactor.
         neuesKabel = New Kabel(Me.getNextIDKabel(),
                                PointsPlusPol,
                                Me,
                                CDec(KabelBreite / 2.0F + NullpunktX),
                                CDec(KabelBreite / 2.0F + NullpunktY),
-                               CDec(m_ScaleFactor / parentRoof.relationToInner),
+                               CDec(m_ScaleFactor / parentRoof.ScaleFactor),
                                p_AnlegeArtDesKabels,
                                art)
 
@@ -200,7 +200,7 @@ Partial Public Class RoofElemente
                                Me,
                                CDec(KabelBreite / 2.0F + NullpunktX),
                                CDec(KabelBreite / 2.0F + NullpunktY),
-                               CDec(m_ScaleFactor / parentRoof.relationToInner),
+                               CDec(m_ScaleFactor / parentRoof.ScaleFactor),
                                p_AnlegeArtDesKabels,
                                art)
 

@@ -152,8 +152,6 @@ Partial Public Class UserRoofComplete
     
 
 
-    Public Property ModulMontage As Object
-
     Public Property ModulsBrush As Brush
 
     Public Property Montage As Object
@@ -366,8 +364,6 @@ Partial Public Class UserRoofComplete
 
     Public Property plainAzimuth As Object
 
-    Public Property relationToInner As Object
-
 
     Public Property roofPerspektive As Object
 
@@ -385,8 +381,6 @@ Partial Public Class UserRoofComplete
     Public Property tempDach As Data.Dachzeichnung
 
     Public Property userOffset_upperLeft_IN_PIXEL As PointF
-
-    Public Property verz_x As Object
 
     Public Property zoomStandart As Single
 
