@@ -70,4 +70,38 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A rail laid for module field 1 is saved with the drawing and read back into a new control:
+    ' it comes back once, still assigned to module field 1.
+    <Fact>
+    Public Sub Schiene_SpeichernUndLesen()
+        Dim gespeichert As Dachzeichnung
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.RoofElemente1.ListeSchienen.Add(New Controls.Rail(New PointF(100, 50), 1, dach.RoofElemente1, New SizeF(300, 4), New List(Of Integer) From {1}, Nothing))
+            gespeichert = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+        End Using
+        gespeichert.ListeDachEckpunkte = RechteckDach().ListeDachEckpunkte
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.DatenZeichnung = gespeichert
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(gespeichert)
+            Assert.Equal(1, dach.RoofElemente1.ListeSchienen.Count)
+            Assert.Equal(New List(Of Integer) From {1}, dach.RoofElemente1.ListeSchienen(0).modulfeldIDList)
+        End Using
+    End Sub
+
+    Private Shared Function RechteckDach() As Dachzeichnung
+        Dim daten As New Dachzeichnung()
+        daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+            New RoofPoint(0, "", New PointF(0, 0)),
+            New RoofPoint(1, "", New PointF(10000, 0)),
+            New RoofPoint(2, "", New PointF(10000, 6000)),
+            New RoofPoint(3, "", New PointF(0, 6000))}
+        Return daten
+    End Function
+
 End Class

@@ -14,8 +14,9 @@ Partial Class Rail
             Me.parentRoofElemente = p_Parent
             m_positionInCM = p_Position_cm
             m_Size = p_Size_cm
-            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
-            Me.Size_cm = p_Size_cm
+            ' Lage und Groesse im Massstab der Zeichnung, wie beim Zoomen (scaleObject).
+            Me.scaleObject(p_Massstab, p_Massstab, 0, 0)
+            Me.modulfeldIDList = TryCast(p_ModulfeldIDList, List(Of Integer))
             If TypeOf p_Art Is enumArtDerSchiene Then m_ArtDerSchiene = DirectCast(p_Art, enumArtDerSchiene)
         End Sub
 
