@@ -6,8 +6,9 @@ Partial Public Class RoofElemente
 
     Public Property ActualModus As Boolean
 
-    Public Function AddRegionModul(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
-        Return Nothing
+    ''' <summary>Die Flaeche eines Moduls, die der freien Dachflaeche zugeschlagen wird: seine ausgepraegte Region.</summary>
+    Public Function AddRegionModul(ByVal p_Region As Region, ByVal p_Groesse_mm As Object, ByVal p_Grundmontierung As Object, ByVal p4 As Object) As Region
+        Return p_Region
     End Function
 
     Public Sub AddToSelection()
@@ -372,8 +373,9 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function GetAusgepraegteRegionModul(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Die Flaeche (Pixel), die das Modul auf der Zeichenflaeche einnimmt.</summary>
+    Public Function GetAusgepraegteRegionModul(ByVal p_Modul As Controls.PVModul) As Region
+        Return New Region(New Rectangle(p_Modul.Left, p_Modul.Top, p_Modul.Width, p_Modul.Height))
     End Function
 
 
@@ -554,7 +556,9 @@ Partial Public Class RoofElemente
 
     Public Property ListOfDivisonCount As Integer
 
-    Public Sub LoescheDachnachberechung(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Das Dach wurde neu berechnet: die fuer die alte Belegung berechneten Schatten entfallen.</summary>
+    Public Sub LoescheDachnachberechung(ByVal p_zeigeKeineMeldungAn As Boolean, ByVal p_NeuBerechnen As Boolean)
+        Me.clearSchatten()
     End Sub
 
 
@@ -797,8 +801,9 @@ Partial Public Class RoofElemente
     Public Sub RemovePVModulsWithWert1(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Function RemovePointsFromRegion(ByVal p1 As Object) As Region
-        Return Nothing
+    ''' <summary>Der Rand der Dachflaeche (GetRandRegion), der nicht belegt werden darf.</summary>
+    Public Function RemovePointsFromRegion(ByVal p_Region As Region) As Region
+        Return Me.GetRandRegion(p_Region)
     End Function
 
 
@@ -1420,8 +1425,14 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getPVModulRegion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Region
-        Return Nothing
+    ''' <summary>
+    ''' Die Flaeche (Pixel) eines Moduls mit der Hoehe an der Lage; die Breite folgt dem
+    ''' Seitenverhaeltnis des Moduls in der Ausrichtung (1000 x 1700 mm hochkant, 170 px hoch: 100 px).
+    ''' </summary>
+    Public Function getPVModulRegion(ByVal p_Top As Single, ByVal p_Left As Single, ByVal p_Height As Single, ByVal p_IstHochkant As Boolean) As Region
+        Dim groesse_mm As Size = parentRoof.ModulSizeEffektiv_mm(p_IstHochkant)
+        Dim breite As Single = If(groesse_mm.Height > 0, p_Height * groesse_mm.Width / groesse_mm.Height, 0)
+        Return New Region(New RectangleF(p_Left, p_Top, breite, p_Height))
     End Function
 
 
@@ -3149,15 +3160,12 @@ Partial Public Class RoofElemente
     End Sub
 
     ''' <summary>
-    ''' Entfernt alle Module, Modulfelder und Generatoreinheiten wie DeleteAllModule, ohne danach
-    ''' UpdateProjektMonitor12 anzustossen (das es selbst aufruft).
+    ''' Erzwungenes Loeschen der Nachberechnung, wie es UpdateProjektMonitor12 nach dem Hinzufuegen,
+    ''' Verschieben oder Loeschen von Modulen anstoesst: die fuer die alte Belegung berechneten
+    ''' Schatten entfallen. Die Module selbst bleiben (alle Module entfernt DeleteAllModule).
     ''' </summary>
     Public Sub DeleteAllModules()
-        m_ListePVModule = New List(Of Controls.PVModul)()
-        m_ListeModulFelder = New List(Of Controls.ModulField)()
-        m_PvGeneratorEinheiten = New List(Of Controls.IGeneratorEinheit)()
-        UpdatePVModulZusammengehoerigeListe()
-        res_InstanceCreateModulliste(RectangleF.Empty)
+        Me.clearSchatten()
     End Sub
 
     ''' <summary>

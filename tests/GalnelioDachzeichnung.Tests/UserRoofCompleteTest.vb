@@ -64,6 +64,12 @@ Public Class UserRoofCompleteTest
             Assert.Equal(6, gelesen.ListePVModule.Count)
             ' The roof covering of the drawing's data is saved with it.
             Assert.Equal(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ.TextKey, gelesen.Dacheindeckung.TextKey)
+
+            ' Removing the first module leaves 6 - 1 = 5; the module's area goes back to the free
+            ' roof area, which the placement preparation computes.
+            dach.RoofElemente1.VorbereitenModulplatzierung()
+            dach.RoofElemente1.DeleteModul(0)
+            Assert.Equal(5, dach.RoofElemente1.ListePVModule.Count)
             For i As Integer = 0 To 5
                 Assert.Equal(gespeichert.ListePVModule(i).Position_m, gelesen.ListePVModule(i).Position_m)
             Next

@@ -293,11 +293,24 @@ Partial Class PVModul
 
     Public Property MitStrangverschaltung As Boolean
 
-    Public Property TopmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+    ' Lage und Hoehe des Moduls auf der Zeichenflaeche (Pixel), wie sie die Flaechenrechnung liest.
+    Public ReadOnly Property TopmitOffsetZeichnungsflaecheVerschattung_Level0 As Single
+        Get
+            Return Me.Top
+        End Get
+    End Property
 
-    Public Property LeftmitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+    Public ReadOnly Property LeftmitOffsetZeichnungsflaecheVerschattung_Level0 As Single
+        Get
+            Return Me.Left
+        End Get
+    End Property
 
-    Public Property HeightMitOffsetZeichnungsflaecheVerschattung_Level0 As Object
+    Public ReadOnly Property HeightMitOffsetZeichnungsflaecheVerschattung_Level0 As Single
+        Get
+            Return Me.Height
+        End Get
+    End Property
 
     Public Sub Focus()
     End Sub
