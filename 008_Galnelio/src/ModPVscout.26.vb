@@ -44,7 +44,7 @@ Partial Public Module ModPVscout
                 If Artikel.Artikelnummer() = p_Artikelnummer Then
                     ' Only available articles are returned. An unavailable match does not end the
                     ' search, so a later entry with the same number can still be found.
-                    If Artikel.Verfuegbar Then Return Artikel
+                    If Artikel.ArtikelIstVerfuegbar Then Return Artikel
                 End If
             End If
         Next
@@ -145,6 +145,30 @@ Partial Public Module ModPVscout
     End Sub
 
     ''' <summary>
+    ''' Die Artikeldatenbanken der Gestellsystemhersteller gibt es, wo das Programm Gestellsysteme berechnet.
+    ''' </summary>
+    Private Function HerstellerDatenbankenAktiv() As Boolean
+        Return ModStyleVerwaltung.GestellsystemberechnungAktiv()
+    End Function
+
+    ''' <summary>
+    ''' Liest die Artikeldatenbanken der Gestellsystemhersteller neu ein.
+    ''' </summary>
+    Private Sub reloadHerstellerDatenbanken()
+        ModDatenbankCalnovia.reloadDatenbanken()
+        ModDatenbankGarleRen.reloadDatenbanken()
+        ModDatenbankElmenia.reloadelmeniaDatenbanken()
+        ModDatenbankIXRATEC.reloadIXRATECDatenbanken()
+        ModDatenbankLANNELIA.reloadLANNELIADatenbanken()
+        ModDatenbankLanvotra.reloadLanvotraDatenbanken()
+        ModDatenbankMiveTro.reloadMiveTroDatenbanken()
+        ModDatenbankRALLATIX.reloadRALLATIXDatenbanken()
+        ModDatenbankSelraRio.reloadSelraRioDatenbanken()
+        ModDatenbankWelvinex.reloadWelvinexDatenbanken()
+        ModDatenbankZenlalio.reloadZenlalioDatenbanken()
+    End Sub
+
+    ''' <summary>
     ''' Manufacturer catalogues are reloaded first. Each field is cleared before its getter runs,
     ''' because the getters only read from disk when the cache is Nothing or empty. This also
     ''' reapplies availability, prices and discounts to fresh data.
@@ -186,7 +210,7 @@ Partial Public Module ModPVscout
         Database_Monitoring_PVscout = Nothing
         getMonitoringDatabasePVscout()
         ' Storage is reloaded only while storage is active and otherwise keeps its cached list.
-        If ModStyleVerwaltung.SpeicherAktiv Then
+        If ModStyleVerwaltung.AkkuAktiv Then
             Database_Akku = Nothing
             getAkkuDatabase()
         End If

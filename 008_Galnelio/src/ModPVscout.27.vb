@@ -263,24 +263,24 @@ Partial Public Module ModPVscout
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function getHakenDatabase() As List(Of Haken)
+    Function getHakenDatabase() As List(Of PVscout.Artikel.Haken)
 
         If Database_Haken Is Nothing OrElse _
             Database_Haken.Count <= 0 Then
 
 
-            Serialisation(Of List(Of Haken)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), Database_Haken, enumSerialisationType.XmlVerschluesselt, False)
+            Serialisation(Of List(Of PVscout.Artikel.Haken)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), Database_Haken, enumSerialisationType.XmlVerschluesselt, False)
 
             ' Setzt Preise und Verfügbarkeit in die Artikel.
             If PreiseUndVerfügbarkeitAktiv() Then
 
-                SetzteVerfuegbarkeit(Of Haken)(Database_Haken, True)
-                SetNeuePreiseAusDb(Of Haken)(Database_Haken, True)
+                SetzteVerfuegbarkeit(Of PVscout.Artikel.Haken)(Database_Haken, True)
+                SetNeuePreiseAusDb(Of PVscout.Artikel.Haken)(Database_Haken, True)
 
             End If
 
             ' Setzt die Rabatgruppe in die Artikel ein
-            setzeArtikelRabattgruppe(Of Haken)(Database_Haken)
+            setzeArtikelRabattgruppe(Of PVscout.Artikel.Haken)(Database_Haken)
 
         End If
 

@@ -66,6 +66,27 @@ Partial Module ModPVscout
     End Function
 
     ''' <summary>
+    ''' Der Ordner der mitgelieferten PV-Modul-Filter (der Datenbankordner, wie bei den Wechselrichterfiltern).
+    ''' </summary>
+    Private Function getStandardImportFilterPV() As String
+        Return getPfadDatabaseInklDirectorySeparatorChar()
+    End Function
+
+    ''' <summary>
+    ''' Das Filterprofil p_Name der Liste; Nothing, wenn sie keines unter dem Namen hält.
+    ''' </summary>
+    Private Function readProfil(ByVal p_Liste As Galnelio.PVGenerator.FilterPVModulListe, ByVal p_Name As String) As Galnelio.PVGenerator.FilterPVModule
+        Return p_Liste.getFilter(p_Name)
+    End Function
+
+    ''' <summary>
+    ''' Legt das Filterprofil unter p_Name in die Liste.
+    ''' </summary>
+    Friend Sub addProfil(ByVal p_Liste As Galnelio.PVGenerator.FilterPVModulListe, ByVal p_Name As String, ByVal p_Profil As Galnelio.PVGenerator.FilterPVModule)
+        p_Liste.setFilter(p_Name, p_Profil)
+    End Sub
+
+    ''' <summary>
     ''' schreibt die Konfiguration der Spalteneinstellungen
     ''' </summary>
     Private Sub writeListeFiltePVModule(ByVal p_Liste As Object)
@@ -285,7 +306,7 @@ Partial Module ModPVscout
 
             ' Only available articles count, so an unavailable article with a matching number is
             ' never returned; the first match wins.
-            If p_artikel.getArtikelnummer = p_Artikelnummer Then
+            If p_artikel.Artikelnummer = p_Artikelnummer Then
                 Return p_artikel
             End If
         Next
@@ -428,7 +449,7 @@ Partial Module ModPVscout
         For Each p_artikel As Calnovia.Artikel.Artikel In p_Datenbank
             ' The article number must match exactly; the first match is returned, or Nothing when
             ' none matches.
-            If p_artikel.getArtikelnummer = p_Artikelnummer Then
+            If p_artikel.Artikelnummer = p_Artikelnummer Then
                 Return p_artikel
             End If
         Next
@@ -456,7 +477,7 @@ Partial Module ModPVscout
         For Each p_artikel As Stuetzen In p_Datenbank
             ' The article number must match exactly; the first match is returned, or Nothing when
             ' none matches.
-            If p_artikel.getArtikelnummer = p_Artikelnummer Then
+            If p_artikel.Artikelnummer = p_Artikelnummer Then
                 Return p_artikel
             End If
         Next
@@ -482,7 +503,7 @@ Partial Module ModPVscout
 
             ' The article number must match exactly; the first matching hook is returned as
             ' IBefestigungsmittel, or Nothing when none matches.
-            If p_artikel.getArtikelnummer = p_Artikelnummer Then
+            If p_artikel.Artikelnummer = p_Artikelnummer Then
                 Return p_artikel
             End If
         Next
@@ -503,7 +524,7 @@ Partial Module ModPVscout
         End If
 
         For Each p_artikel As Unterkonstruktion In p_Database
-            If p_artikel.getArtikelnummer = p_Artikelnummer Then
+            If p_artikel.Artikelnummer = p_Artikelnummer Then
                 Return p_artikel
             End If
         Next
