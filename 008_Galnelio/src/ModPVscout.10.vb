@@ -227,7 +227,7 @@ Partial Public Module ModPVscout
         ' only afterwards.
         g_projekt = Nothing
         g_neuesProjektNeuLaden()
-        g_projekt = New Projekt(g_SettingsApplication)
+        g_projekt = New Projekt()
     End Sub
     '
     '        ***********************************************************************************

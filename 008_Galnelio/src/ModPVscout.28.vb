@@ -120,7 +120,7 @@ Partial Module ModPVscout
 		For Each it As Galnelio.Artikel.PvSpeicher In lstbatteriesDB
 			If Not it Is Nothing Then
 				If (it.hersteller = p_Hersteller) Then
-					Return (it.herstellerkuerzel)
+					Return (it.HerstellerID)
 				End If
 			End If
 		Next

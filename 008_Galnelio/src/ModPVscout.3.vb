@@ -142,7 +142,7 @@ Partial Public Module ModPVscout
         ' here. Returning False skips project, database and main window creation.
         If g_SplashScreenLicenseNotValid Then Return False
 
-        g_projekt = New Projekt(g_SettingsApplication)
+        g_projekt = New Projekt()
 
         ' The database is loaded after the project exists and before FrmMain is created and
         ' initialised.
@@ -241,7 +241,7 @@ Partial Public Module ModPVscout
     ''' Die Meldung der Nennleistung, die auf die Dächer passt (aus der Abschätzung der Dachbelegung).
     ''' </summary>
     Private Function getStatusMonitorNennleistungSystem(ByVal p_MitPVSpeicher As Boolean) As StatusMonitor.Objekt
-        Return PVscout.ModPVscout.getNennleistungMsgObjekt(getAbgeschaetzteAnzahlModule(p_MitPVSpeicher), p_MitPVSpeicher)
+        Return getNennleistungMsgObjekt(getAbgeschaetzteAnzahlModule(p_MitPVSpeicher), p_MitPVSpeicher)
     End Function
 
     Private Sub showStatusMonitorObjekt(ByVal p_Sender As Object, ByVal p_Objekt As StatusMonitor.Objekt)
@@ -294,7 +294,7 @@ Partial Public Module ModPVscout
 
     Public Function getObrotorArtikelOptionen() As Obrotor.Ballastberechnung.ArtikelOption
 
-        Return g_projekt.getObrotorArtikelOptionen
+        Return g_projekt.ObrotorArtikelOptionen
 
     End Function
 

@@ -30,6 +30,8 @@ Namespace Galnelio.Artikel
         Public Property IstEigenerArtikel As Boolean
         ''' <summary>Ob der Artikel lieferbar ist; nicht verfügbare Artikel lassen die Auswahlen aus, wenn sie die Verfügbarkeit beachten.</summary>
         Public Property ArtikelIstVerfuegbar As Boolean = True
+        ''' <summary>Ob der Artikel in der Datenbank aktiv ist; inaktive Einträge lassen die Suchen in den Datenbanken aus.</summary>
+        Public Property Aktiv As Boolean = True
 
         Public Sub New()
             MyBase.New()
@@ -85,6 +87,10 @@ Namespace Galnelio.Artikel
             Return result
         End Function
 
+        Public Overridable Function Clone() As Object
+            Return Me.Copy()
+        End Function
+
         ''' <summary>
         ''' Kopiert die Eigenschaften dieser Klasse auf p_obj; die abgeleiteten Artikel kopieren ihre
         ''' eigenen, wenn p_onlyBaseClass nicht gesetzt ist.
@@ -108,6 +114,7 @@ Namespace Galnelio.Artikel
             ziel.VersionsZusatzNummer = Me.VersionsZusatzNummer
             ziel.IstEigenerArtikel = Me.IstEigenerArtikel
             ziel.ArtikelIstVerfuegbar = Me.ArtikelIstVerfuegbar
+            ziel.Aktiv = Me.Aktiv
         End Sub
 
 #End Region
@@ -211,6 +218,8 @@ Namespace Galnelio.Artikel
                     IstEigenerArtikel = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case "ArtikelIstVerfuegbar"
                     ArtikelIstVerfuegbar = XmlConvert.ToBoolean(p_reader.ReadElementString())
+                Case "Aktiv"
+                    Aktiv = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case Else
                     Return False
             End Select
@@ -251,6 +260,7 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("VersionsZusatzNummer", XmlConvert.ToString(VersionsZusatzNummer))
             p_writer.WriteElementString("IstEigenerArtikel", XmlConvert.ToString(IstEigenerArtikel))
             p_writer.WriteElementString("ArtikelIstVerfuegbar", XmlConvert.ToString(ArtikelIstVerfuegbar))
+            p_writer.WriteElementString("Aktiv", XmlConvert.ToString(Aktiv))
         End Sub
 
 #End Region

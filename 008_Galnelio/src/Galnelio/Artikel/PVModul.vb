@@ -299,7 +299,7 @@ Namespace Galnelio.Artikel
             Return New PVModul(Me)
         End Function
 
-        Public Function Clone() As Object
+        Public Overrides Function Clone() As Object
             Return Copy()
         End Function
 

@@ -290,7 +290,7 @@ Namespace Galnelio.Artikel
             Return AnzahlBatteriemodule
         End Function
 
-        Public Function Clone() As Object
+        Public Overrides Function Clone() As Object
             Return Copy()
         End Function
 

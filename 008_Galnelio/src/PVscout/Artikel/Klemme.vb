@@ -6,12 +6,5 @@ Namespace PVscout.Artikel
     Public Class Klemme
         Inherits Galnelio.Artikel.Artikel
 
-        ''' <summary>
-        ''' Eine Kopie der Klemme.
-        ''' </summary>
-        Public Function Clone() As Object
-            Return Me.Copy()
-        End Function
-
     End Class
 End Namespace
