@@ -59,9 +59,9 @@ Partial Public Module ModPVscout
             For Each artikel In liste
                 If TypeOf artikel Is Wechselrichter Then
                     anzahlWR = Wechselrichter.getAnzahlkVAWR(CType(artikel, Wechselrichter))
-                ElseIf TypeOf artikel Is PVModul Then
-                    anzahlWR = Wechselrichter.getAnzahlkVAWR(CType(artikel, PVModul))
-                    zusatzgarantie = NOKSolarmodul.getZusatzgarantie(CType(artikel, PVModul))
+                ElseIf TypeOf artikel Is Galnelio.Artikel.PVModul Then
+                    anzahlWR = Wechselrichter.getAnzahlkVAWR(CType(artikel, Galnelio.Artikel.PVModul))
+                    zusatzgarantie = NOKSolarmodul.getZusatzgarantie(CType(artikel, Galnelio.Artikel.PVModul))
                     available = zusatzgarantie.ToString()
                 End If
 
@@ -152,19 +152,19 @@ Partial Public Module ModPVscout
 
             ' With no settings or no export location, a new settings object is created, saved and
             ' reloaded, so the reads below never hit Nothing.
-            If (g_SettingsApplication Is Nothing OrElse g_SettingsApplication.SpeicherortExPort Is Nothing) Then
+            If (g_SettingsApplication Is Nothing OrElse g_SettingsApplication.PfadStuecklistenexport Is Nothing) Then
                 g_SettingsApplication = New Galnelio.Settings()
-                g_SettingsApplication.Save()
-                g_SettingsApplication.Reload()
+                g_SettingsApplication.SaveSettings()
+                g_SettingsApplication.ReadSettings()
             End If
 
             ' An empty export location leaves the dialog's default folder. A location that does
             ' not exist yet is created first so the dialog can open in it.
-            If Not String.IsNullOrEmpty(g_SettingsApplication.SpeicherortExPort) Then
-                If Not System.IO.Directory.Exists(g_SettingsApplication.SpeicherortExPort) Then
-                    System.IO.Directory.CreateDirectory(g_SettingsApplication.SpeicherortExPort)
+            If Not String.IsNullOrEmpty(g_SettingsApplication.PfadStuecklistenexport) Then
+                If Not System.IO.Directory.Exists(g_SettingsApplication.PfadStuecklistenexport) Then
+                    System.IO.Directory.CreateDirectory(g_SettingsApplication.PfadStuecklistenexport)
                 End If
-                dlgFilespeichern.InitialDirectory = g_SettingsApplication.SpeicherortExPort
+                dlgFilespeichern.InitialDirectory = g_SettingsApplication.PfadStuecklistenexport
             End If
 
             If dlgFilespeichern.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -305,18 +305,18 @@ Partial Public Module ModPVscout
 
             ' Same fallback as for the bill of materials export: settings are created, saved and
             ' reloaded when missing.
-            If (g_SettingsApplication Is Nothing OrElse g_SettingsApplication.SpeicherortExPort Is Nothing) Then
+            If (g_SettingsApplication Is Nothing OrElse g_SettingsApplication.PfadStuecklistenexport Is Nothing) Then
                 g_SettingsApplication = New Galnelio.Settings()
-                g_SettingsApplication.Save()
-                g_SettingsApplication.Reload()
+                g_SettingsApplication.SaveSettings()
+                g_SettingsApplication.ReadSettings()
             End If
 
-            If Not String.IsNullOrEmpty(g_SettingsApplication.SpeicherortExPort) Then
-                If Not System.IO.Directory.Exists(g_SettingsApplication.SpeicherortExPort) Then
-                    System.IO.Directory.CreateDirectory(g_SettingsApplication.SpeicherortExPort)
+            If Not String.IsNullOrEmpty(g_SettingsApplication.PfadStuecklistenexport) Then
+                If Not System.IO.Directory.Exists(g_SettingsApplication.PfadStuecklistenexport) Then
+                    System.IO.Directory.CreateDirectory(g_SettingsApplication.PfadStuecklistenexport)
                 End If
 
-                dlgFilespeichern.SelectedPath = g_SettingsApplication.SpeicherortExPort
+                dlgFilespeichern.SelectedPath = g_SettingsApplication.PfadStuecklistenexport
 
             End If
 

@@ -98,7 +98,7 @@ Partial Module ModPVscout
 
         ' Without a Stueckliste the price stays 0 and nothing is calculated.
         If g_projekt.getStueckliste() IsNot Nothing Then
-            g_dlgMain_GetStuecklisteGesamtpreis(getFrmMain(), preis, p_NeuBerechnen)
+            g_dlgMain_GetStuecklisteGesamtpreis(g_dlgMain, preis, p_NeuBerechnen)
         End If
 
         Return preis
@@ -107,7 +107,7 @@ Partial Module ModPVscout
     Public Function calcSpezifischerPreis(ByVal gesamtPreis As Decimal) As Decimal
         Dim spezifischerPreis As Decimal = 0
         Dim anlagengroesse As Decimal = 0
-        g_dlgMain_GetAnlagengroesseByStueckliste(getFrmMain(), anlagengroesse)
+        g_dlgMain_GetAnlagengroesseByStueckliste(g_dlgMain, anlagengroesse)
         ' A system size of zero gives 0 instead of dividing by zero.
         If anlagengroesse <> 0 Then
             spezifischerPreis = gesamtPreis / anlagengroesse
@@ -159,8 +159,8 @@ Partial Module ModPVscout
 
     'Projekt-Datei auslesen und zuweisen
     Public Function OpenProject(ByVal p_str As String, p_ProjectImport As Boolean) As Boolean
-        getFrmMain().setzeStatusLeiste("", False)
-        getFrmMain().Refresh()
+        g_dlgMain.setzeStatusLeiste("", False)
+        g_dlgMain.Refresh()
         Dim fs As FileStream = Nothing
         Try
 
@@ -175,7 +175,7 @@ Partial Module ModPVscout
                     ' the project open.
                     If FrmMain.CheckForInternetConnection() AndAlso MsgBox(t("Die Dachzeichnung '|' wurde im PVScout nicht gefunden. Soll der PVScout nach Updates suchen?") _
                         , MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "") = MsgBoxResult.Yes Then
-                        InternetUpdateStarten(getFrmMain(), False, "", False, True)
+                        InternetUpdateStarten(g_dlgMain, False, "", False, True)
                     End If
                 End If
             End If
@@ -195,14 +195,14 @@ Partial Module ModPVscout
                         ' Modules whose name contains "BIM" are copied into the user data list so
                         ' they stay available outside this project.
                         If bim.getName().Contains("BIM") Then
-                            Dim modullListe As List(Of PVModul) = Nothing
+                            Dim modullListe As List(Of Galnelio.Artikel.PVModul) = Nothing
                             ' A missing or unreadable list starts empty.
-                            Serialisation(Of List(Of PVModul)).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), modullListe, enumSerialisationType.unverschlüsselt, False)
+                            Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), modullListe, enumSerialisationType.unverschlüsselt, False)
                             If modullListe Is Nothing Then
-                                modullListe = New List(Of PVModul)
+                                modullListe = New List(Of Galnelio.Artikel.PVModul)
                             End If
                             Dim found As Boolean = False
-                            For Each item As PVModul In modullListe
+                            For Each item As Galnelio.Artikel.PVModul In modullListe
                                 ' Name and leistung together identify a module, so the same module
                                 ' is never stored twice.
                                 If item.getName = bim.getName AndAlso item.leistung = bim.leistung Then
@@ -211,9 +211,9 @@ Partial Module ModPVscout
                                 End If
                             Next
                             If found = False Then
-                                modullListe.Add(CType(zeichnung.GetPVModulglobal, PVModul))
+                                modullListe.Add(CType(zeichnung.GetPVModulglobal, Galnelio.Artikel.PVModul))
                             End If
-                            Serialisation(Of List(Of PVModul)).startSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), modullListe, enumSerialisationType.unverschlüsselt, False)
+                            Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), modullListe, enumSerialisationType.unverschlüsselt, False)
 
                         End If
                     End If
@@ -240,24 +240,24 @@ Partial Module ModPVscout
 
             setzeDachplan_Projekt(Nothing, Color.FromArgb(-1))
 
-            If (getFrmMain().getDachzeichnungsliste.getLetztesDachelement IsNot Nothing) AndAlso TypeOf (getFrmMain().getDachzeichnungsliste.getLetztesDachelement) Is GUI.PVGenerator.UserDachZeichnung Then
-                DirectCast(getFrmMain().getDachzeichnungsliste.getLetztesDachelement, GUI.PVGenerator.UserDachZeichnung).setDachhintegriertPath(getDachhintegriertPath())
+            If (g_dlgMain.getDachzeichnungsliste.getLetztesDachelement IsNot Nothing) AndAlso TypeOf (g_dlgMain.getDachzeichnungsliste.getLetztesDachelement) Is GUI.PVGenerator.UserDachZeichnung Then
+                DirectCast(g_dlgMain.getDachzeichnungsliste.getLetztesDachelement, GUI.PVGenerator.UserDachZeichnung).setDachhintegriertPath(getDachhintegriertPath())
             End If
 
             ' The path and file name are set only after every file check has passed.
             g_projekt.ProjektdateiNameMitPfad = p_str
-            getFrmMain().setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
-            m_Projektdateiname = getFrmMain().getProjektdateiname(p_str)
-            CType(getFrmMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
-            getFrmMain.DoPropertyChanged()
+            g_dlgMain.setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
+            m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
+            CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+            g_dlgMain.DoPropertyChanged()
             Return True
         Catch ex As Exception
-            getFrmMain.DoPropertyChanged()
+            g_dlgMain.DoPropertyChanged()
             MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
             ' This runs on every exit, including the early False returns.
-            getFrmMain.DoPropertyChanged()
+            g_dlgMain.DoPropertyChanged()
             If fs IsNot Nothing Then fs.Close()
         End Try
         ' Reached only after an exception, because every other path returns earlier.

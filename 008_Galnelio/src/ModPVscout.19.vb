@@ -41,7 +41,7 @@ Partial Module ModPVscout
                         If ModMsgBox.MsgBox("Das geladene Projekt ist defekt. Soll nach einer Online-Lösung gesucht werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                             ' The update is offered only with a connection and a Yes answer, and
                             ' loading continues afterwards either way.
-                            InternetUpdateStarten(TheMainWindow, False, "", False, True)
+                            InternetUpdateStarten(g_dlgMain, False, "", False, True)
                         End If
                     End If
                 End If
@@ -77,16 +77,16 @@ Partial Module ModPVscout
         ' -1 sets every ARGB bit, which is opaque white.
         setzeAuswahl(Nothing, Color.FromArgb(-1))
 
-        If TheMainWindow.ActiveMdiChild.Tag IsNot Nothing Then
-            If TypeOf (TheMainWindow.ActiveMdiChild.Tag) Is UserDachZeichnung Then
+        If g_dlgMain.ActiveMdiChild.Tag IsNot Nothing Then
+            If TypeOf (g_dlgMain.ActiveMdiChild.Tag) Is UserDachZeichnung Then
                 ' The open roof drawing gets the data of the newly loaded project. This only
                 ' happens when the active window's Tag holds a UserDachZeichnung.
-                DirectCast(TheMainWindow.ActiveMdiChild.Tag, UserDachZeichnung).DatenDachzeichnung = getDatenDachzeichnung()
+                DirectCast(g_dlgMain.ActiveMdiChild.Tag, UserDachZeichnung).DatenDachzeichnung = getDatenDachzeichnung()
             End If
         End If
 
-        CType(TheMainWindow, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
-        TheMainWindow.Refresh()
+        CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+        g_dlgMain.Refresh()
 
         Return True
     End Function
@@ -111,7 +111,7 @@ Partial Module ModPVscout
         ' standard project folder.
         dateiInfo = New FileInfo(FileName)
         startVerzeichnis = PfadProjekteStandard
-        TheMainWindow.Update()
+        g_dlgMain.Update()
 
         ' Startverzeichnis setzen
         If Not File.Exists(FileName) Then
@@ -120,7 +120,7 @@ Partial Module ModPVscout
                     Directory.CreateDirectory(startVerzeichnis)
                 Catch ex As Exception
                     EreignisViewer.Write("")
-                    TheMainWindow.Refresh()
+                    g_dlgMain.Refresh()
                     Return False
                 End Try
             End If
@@ -136,7 +136,7 @@ Partial Module ModPVscout
             Return LoadProject(theOpenFileDialog.FileName, False)
         Else
             ' Aktualisierung Bildschirm
-            TheMainWindow.Refresh()
+            g_dlgMain.Refresh()
             Return False
         End If
 
@@ -296,8 +296,8 @@ Partial Module ModPVscout
 
 
     Private Sub g_dlgMain_HoleLieferantVonStandort(ByVal sender As Object, _
-                                                 ByVal p_kompletteStandortId, _
-                                                 ByVal p_func)
+                                                 ByVal p_kompletteStandortId As Object, _
+                                                 ByVal p_func As Object)
         Dim _liste As List(Of Lieferant) = Nothing
         _liste = getLieferantenVonEinerKonplettenID(p_kompletteStandortId)
         ' The delegate gets Nothing when no site file matches.
@@ -305,10 +305,10 @@ Partial Module ModPVscout
     End Sub
 
     Private Sub g_dlgMain_UserStandort_LieferantChanged(ByVal sender As Object, _
-                                                      ByVal p_kompletteStandortId, _
-                                                      ByVal p_land, _
-                                                      ByVal p_lieferant, _
-                                                      ByVal func, _
+                                                      ByVal p_kompletteStandortId As Object, _
+                                                      ByVal p_land As Object, _
+                                                      ByVal p_lieferant As Object, _
+                                                      ByVal func As Object, _
                                                       ByVal pManuelleLasteingabe As Boolean)
         Dim pDateiname As String
 
@@ -331,7 +331,7 @@ Partial Module ModPVscout
         aktualisiereStandortAufGui(func, g_projekt, False)
     End Sub
 
-    Private Sub g_dlgMain_UserStandort_schreibeWerteAufGui(ByVal sender As Object, ByVal p_kompletteStandortId, ByVal func, ByVal land, ByVal p_func)
+    Private Sub g_dlgMain_UserStandort_schreibeWerteAufGui(ByVal sender As Object, ByVal p_kompletteStandortId As Object, ByVal func As Object, ByVal land As Object, ByVal p_func As Object)
         'ermittle nach kompletter Standort ID die liste der lieferanten
         Dim _liste As List(Of Lieferant) = Nothing
         _liste = getLieferantenVonEinerKonplettenID(p_kompletteStandortId)

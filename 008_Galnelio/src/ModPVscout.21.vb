@@ -33,7 +33,7 @@ Partial Public Module ModPVscout
         If Not pÄdbAttribute Is Nothing Then
             If Not p_dbDbPreise Is Nothing Then
                 'Angebotsdaten-Form wird erzeugt
-                frmAngebotsdaten = New FrmAngebotdaten(TopLevelControl, StringTable(82), pÄdbAttribute, p_dbDbPreise, pDbVerfuegbarkeiten, pMelvaToArtNr)
+                frmAngebotsdaten = New FrmAngebotdaten(g_dlgMain, StringTable.Strings.Lookup(82), pÄdbAttribute, p_dbDbPreise, pDbVerfuegbarkeiten, pMelvaToArtNr)
                 ' All save handlers are attached before the form can be shown, so every save
                 ' raised in the dialog reaches the XML writers.
                 AddHandler frmAngebotsdaten.SchreibeBenutzerartikelnummernDatenbank, AddressOf schreibeBenutzerArtikelnummernInDB
@@ -50,15 +50,15 @@ Partial Public Module ModPVscout
 
                 Else
                     'Formular wird von einem anderen Handler angefordert
-                    StartAngebotsdatenbankDialog(TopLevelControl, frmAngebotsdaten)
+                    StartAngebotsdatenbankDialog(g_dlgMain, frmAngebotsdaten)
                 End If
             Else
                 ' A missing price list gets the same message as a missing article list, so the
                 ' user cannot tell the two apart.
-                Windows.Forms.MessageBox.Show(StringTable(119734), StringTable(127362), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                Windows.Forms.MessageBox.Show(StringTable.Strings.Lookup(119734), StringTable.Strings.Lookup(127362), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             End If
         Else
-            Windows.Forms.MessageBox.Show(StringTable(119734), StringTable(127362), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+            Windows.Forms.MessageBox.Show(StringTable.Strings.Lookup(119734), StringTable.Strings.Lookup(127362), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
         End If
 
     End Sub
@@ -100,7 +100,7 @@ Partial Public Module ModPVscout
         End If
 
         ' ########## formular erzeugen ###############
-        frmPvModule = New FrmPVModule(TopLevelControl, StringTable(127438), pBenutzerPVModulListe, pSolSPVModulListe, _
+        frmPvModule = New FrmPVModule(g_dlgMain, StringTable.Strings.Lookup(127438), pBenutzerPVModulListe, pSolSPVModulListe, _
                                       getNewPVModulFormForCopy, _
                                       objLanguageString)
         AddHandler frmPvModule.schreibePVModuleInBenutzerDatenbank, AddressOf schreibeBenutzerModulInDB
@@ -118,13 +118,13 @@ Partial Public Module ModPVscout
 
         Else
             'Formular wird von einem anderen Handler angefordert
-            If (StartEigenschaftenAendernPVModuleDialog(TopLevelControl, frmPvModule) = DialogResult.OK) Then
+            If (StartEigenschaftenAendernPVModuleDialog(g_dlgMain, frmPvModule) = DialogResult.OK) Then
                 ' Only the module dialog sets this flag after OK. The storage and distributor
                 ' dialogs leave it untouched.
                 DialogEditierDaten = True
                 ' On OK the form's whole module list is written to the user database. This is in
                 ' addition to the save events the form can raise while open.
-                schreibeBenutzerModulListeInDB(TopLevelControl, frmPvModule.PVModulListe)
+                schreibeBenutzerModulListeInDB(g_dlgMain, frmPvModule.PVModulListe)
             End If
         End If
 
@@ -173,7 +173,7 @@ Partial Public Module ModPVscout
 
         pMelvaToWechselrichterliste = getWechselrichterDatabase()
 
-        frmPvSpeicher = New FrmPVSpeicher(TopLevelControl, StringTable(127439), _
+        frmPvSpeicher = New FrmPVSpeicher(g_dlgMain, StringTable.Strings.Lookup(127439), _
                                           pBenutzerPVSpeicherListeXML, pMelvaToSpeicherListe, pBenutzerWrL, pMelvaToWechselrichterliste, _
                                           New Artikel.PvSpeicher(), objLanguageString)
         AddHandler frmPvSpeicher.schreibePVSpeicherInBenutzerDatenbank, AddressOf schreibeBenutzerPVSpeicherInDB
@@ -190,9 +190,9 @@ Partial Public Module ModPVscout
 
         Else
             'Formular wird von einem anderen Handler angefordert
-            If StartEigenschaftenAendernAkkuDialog(TopLevelControl, frmPvSpeicher) = DialogResult.OK Then
+            If StartEigenschaftenAendernAkkuDialog(g_dlgMain, frmPvSpeicher) = DialogResult.OK Then
                 ' On OK the form's whole battery list is written back to the user database.
-                schreibeBenutzerPVSpeicherListeInDB(TopLevelControl, frmPvSpeicher.Akkuliste)
+                schreibeBenutzerPVSpeicherListeInDB(g_dlgMain, frmPvSpeicher.Akkuliste)
             End If
         End If
 
@@ -224,7 +224,7 @@ Partial Public Module ModPVscout
         Helper.XML.Serialisation(Of List(Of Artikel.Modulverteiler)).startDeSerialize(pfadLandaNexDatenbanken & c_DateinameDatenbank_Modulverteiler, pMelvaToModulverteilerListe, Helper.XML.enumSerialisationType.xtsExtended, False)
 
         ' A new empty Modulverteiler is passed to the form as a template.
-        frmModulverteiler = New FrmModulverteiler(TopLevelControl, StringTable(127547), pBenutzerModulverteilerListe, pMelvaToModulverteilerListe, New Artikel.Modulverteiler, objLanguageString)
+        frmModulverteiler = New FrmModulverteiler(g_dlgMain, StringTable.Strings.Lookup(127547), pBenutzerModulverteilerListe, pMelvaToModulverteilerListe, New Artikel.Modulverteiler, objLanguageString)
 
 
         AddHandler frmModulverteiler.schreibeModulverteilerInBenutzerDatenbank, AddressOf bew
@@ -235,8 +235,8 @@ Partial Public Module ModPVscout
             AddHandler DirectCast(sender, FrmMain).Datenbank_Eigenschaften_Aendern_Modulverteiler, AddressOf frmModulverteiler.DialogAnzeigen
         Else
             'Formular wird von einem anderen Handler angefordert
-            If StartEigenschaftenAendernModulverteilerDialog(TopLevelControl, frmModulverteiler) = DialogResult.OK Then
-                schreibeBenutzerModulverteilerListeInDB(TopLevelControl, frmModulverteiler.Modulverteilerliste)
+            If StartEigenschaftenAendernModulverteilerDialog(g_dlgMain, frmModulverteiler) = DialogResult.OK Then
+                schreibeBenutzerModulverteilerListeInDB(g_dlgMain, frmModulverteiler.Modulverteilerliste)
             End If
         End If
 

@@ -37,18 +37,18 @@ Partial Module ModPVscout
         ' unchanged.
         lstWRDatabase = reduziereWRDatabase(lstWRDatabase)
 
-        ctlWR = New FrmWechselrichter(g_frmMain, LokaleSprache.getText(""), lstBenutzerWR, lstWRDatabase, New PVscout.Artikel.Wechselrichter, objLanguageString)
+        ctlWR = New FrmWechselrichter(g_dlgMain, LokaleSprache.getText(""), lstBenutzerWR, lstWRDatabase, New PVscout.Artikel.Wechselrichter, objLanguageString)
         ' The dialog saves during its run through these events, so the file is already written
         ' when ShowDialog returns.
         AddHandler ctlWR.schreibeWRInBenutzerDatenbank, AddressOf schreibeBenutzerWRInDB
         AddHandler ctlWR.schreibeWRListeInBenutzerDatenbank, AddressOf schreibeBenutzerWRListeInDB
-        g_frmMain.AddOwnedForm(ctlWR)
+        g_dlgMain.AddOwnedForm(ctlWR)
         ' OK and Cancel are handled the same way, because any saving has already happened through
         ' the events.
         If ctlWR.ShowDialog <> DialogResult.OK Then
 
         End If
-        g_frmMain.RemoveOwnedForm(ctlWR)
+        g_dlgMain.RemoveOwnedForm(ctlWR)
         ' Removing the handlers after the dialog closes keeps the module's methods from staying
         ' attached to the closed form.
         RemoveHandler ctlWR.schreibeWRInBenutzerDatenbank, AddressOf schreibeBenutzerWRInDB
@@ -59,7 +59,7 @@ Partial Module ModPVscout
         ' The form is disposed only after it has been detached from its owners and its events.
         ctlWR.Dispose()
         Database_Wechselrichter = Nothing
-        g_frmMain.setStatusBarText("", False)
+        g_dlgMain.setStatusBarText("", False)
     End Sub
     Private Sub schreibeBenutzerWRListeInDB(ByVal sender As Object, p_BenutzerPVModulListe As List(Of PVscout.Artikel.Wechselrichter))
         Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(), p_BenutzerPVModulListe)
@@ -168,10 +168,10 @@ Partial Module ModPVscout
         End If
         g_projekt.Kundendaten = p_benutzerKundendaten
 
-        ' g_frmMain must have an active MDI child here. Only a UserKundendaten control is
+        ' g_dlgMain must have an active MDI child here. Only a UserKundendaten control is
         ' reloaded, so it shows the newly taken-over customer.
-        If Not g_frmMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_frmMain.ActiveMdiChild.ActiveControl) Is UserKundendaten Then
-            TryCast(g_frmMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
+        If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserKundendaten Then
+            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenKundendaten(ByVal sender As Object)
@@ -181,17 +181,17 @@ Partial Module ModPVscout
         lst_Kundendaten = Nothing
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Kontakt.Kundendaten)).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(), lst_Kundendaten)
 
-        ctlKundendaten = New FrmKundendaten(g_frmMain, LokaleSprache.getText(""), lst_Kundendaten, objLanguageString)
+        ctlKundendaten = New FrmKundendaten(g_dlgMain, LokaleSprache.getText(""), lst_Kundendaten, objLanguageString)
         ' Writes and the takeover into the project happen through these events while the dialog is
         ' open. The dialog result is not used.
         AddHandler ctlKundendaten.schreibeKundendatenInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenInDB
         AddHandler ctlKundendaten.schreibeKundendatenListeInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenListeInDB
         AddHandler ctlKundendaten.uebernehmeKundendaten, AddressOf uebernehmeBenutzerKundendaten
-        g_frmMain.AddOwnedForm(ctlKundendaten)
+        g_dlgMain.AddOwnedForm(ctlKundendaten)
         If ctlKundendaten.ShowDialog <> DialogResult.OK Then
 
         End If
-        g_frmMain.RemoveOwnedForm(ctlKundendaten)
+        g_dlgMain.RemoveOwnedForm(ctlKundendaten)
         RemoveHandler ctlKundendaten.schreibeKundendatenInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenInDB
         RemoveHandler ctlKundendaten.schreibeKundendatenListeInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenListeInDB
         RemoveHandler ctlKundendaten.uebernehmeKundendaten, AddressOf uebernehmeBenutzerKundendaten
@@ -222,10 +222,10 @@ Partial Module ModPVscout
         End If
         g_projekt.Projektdaten.Ansprechpartner = p_benutzerAnsprechpartner
 
-        ' g_frmMain must have an active MDI child here. Only a UserProjektdaten control is
+        ' g_dlgMain must have an active MDI child here. Only a UserProjektdaten control is
         ' reloaded, so it shows the newly taken-over contact.
-        If Not g_frmMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_frmMain.ActiveMdiChild.ActiveControl) Is UserProjektdaten Then
-            TryCast(g_frmMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
+        If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserProjektdaten Then
+            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenAnsprechpartner(ByVal sender As Object)
@@ -233,14 +233,14 @@ Partial Module ModPVscout
 
         ' The contact list is read when the dialog is created. Only the list-save event and the
         ' takeover event are wired.
-        ctlAnsprechpartner = New FrmAnsprechpartner(g_frmMain, LokaleSprache.getText(""), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
+        ctlAnsprechpartner = New FrmAnsprechpartner(g_dlgMain, LokaleSprache.getText(""), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
         AddHandler ctlAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
         AddHandler ctlAnsprechpartner.uebernehmeAnsprechpartner, AddressOf uebernehmeBenutzerAnsprechpartner
-        g_frmMain.AddOwnedForm(ctlAnsprechpartner)
+        g_dlgMain.AddOwnedForm(ctlAnsprechpartner)
         If ctlAnsprechpartner.ShowDialog <> DialogResult.OK Then
 
         End If
-        g_frmMain.RemoveOwnedForm(ctlAnsprechpartner)
+        g_dlgMain.RemoveOwnedForm(ctlAnsprechpartner)
         RemoveHandler ctlAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
         RemoveHandler ctlAnsprechpartner.uebernehmeAnsprechpartner, AddressOf uebernehmeBenutzerAnsprechpartner
     End Sub

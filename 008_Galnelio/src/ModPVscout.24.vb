@@ -58,7 +58,7 @@ Partial Public Module ModPVscout
             ' Colours and settings are applied to the running program before Save(), so the saved
             ' file matches what is in use.
             uebernehmeProgrammeinstellungen()
-            g_SettingsApplication.Save()
+            g_SettingsApplication.SaveSettings()
 
             ' Folders are created only if network mode is active, a network path is set and
             ' parallel update is switched on. The path check keeps a null path away from
@@ -202,7 +202,7 @@ Partial Public Module ModPVscout
             g_SettingsApplication.WIN32_PROXY_Password = dlgNetzwerk.Password
             g_SettingsApplication.WIN32_PROXY_Domain = dlgNetzwerk.Domain
 
-            g_SettingsApplication.Save()
+            g_SettingsApplication.SaveSettings()
         End If
 
         If (TypeOf p_sender Is FrmMain) Then

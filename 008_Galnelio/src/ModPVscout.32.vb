@@ -21,6 +21,25 @@ Partial Public Module ModPVscout
 
 #Region "Artikelverwaltung"
     ''' <summary>
+    ''' Die Gruppen, nach denen die Stückliste sortiert wird, in ihrer Reihenfolge.
+    ''' </summary>
+    Public Enum ArtikelSortierung
+        PvModul
+        Wechselrichter
+        KabelStrecke
+        Verbindung
+        Freischalter
+        Modulverteiler
+        Haken
+        Klemme
+        Schiene
+        Unterkonstruktion
+        Stützen
+        Schraube
+        Monitoringgeraet
+    End Enum
+
+    ''' <summary>
     ''' Builds a fresh table on every call that maps each catalogue Artikel to the ArtikelSortierung
     ''' category used to sort the parts list. Keys are Artikel objects and values are boxed
     ''' ArtikelSortierung members, so callers must cast a value back before using it. The result is
