@@ -14,11 +14,11 @@ Partial Public Module ModPVscout
         ElseIf getHauptdach().Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
             If getHauptdach().ListePVModule IsNot Nothing AndAlso getHauptdach().ListePVModule.Count > 0 Then
                 vorhanden = True
-            ElseIf My.Forms.MainForm.AktivesModul IsNot Nothing _
-                AndAlso TypeOf My.Forms.MainForm.AktivesModul Is GUI.PVGenerator.UserDachZeichnung _
-                AndAlso DirectCast(My.Forms.MainForm.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung IsNot Nothing _
-                AndAlso DirectCast(My.Forms.MainForm.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung.RoofElemente.ListePVModule IsNot Nothing _
-                AndAlso DirectCast(My.Forms.MainForm.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung.RoofElemente.ListePVModule.Count > 0 Then
+            ElseIf g_dlgMain.AktivesModul IsNot Nothing _
+                AndAlso TypeOf g_dlgMain.AktivesModul Is GUI.PVGenerator.UserDachZeichnung _
+                AndAlso DirectCast(g_dlgMain.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung IsNot Nothing _
+                AndAlso DirectCast(g_dlgMain.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung.RoofElemente.ListePVModule IsNot Nothing _
+                AndAlso DirectCast(g_dlgMain.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Zeichnung.RoofElemente.ListePVModule.Count > 0 Then
                 vorhanden = True
             End If
         End If
