@@ -32,12 +32,12 @@ Partial Module ModPVscout
         lstBenutzerWR = Nothing
         Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(), lstBenutzerWR)
         lstWRDatabase = Nothing
-        Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startDeSerialize(ModPfadangaben.getPfadDatenbankInklDirectorySeparatorChar(), lstWRDatabase)
+        Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startDeSerialize(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), lstWRDatabase)
         ' The database list is reduced before the dialog sees it. The user list is passed on
         ' unchanged.
         lstWRDatabase = reduziereWRDatabase(lstWRDatabase)
 
-        ctlWR = New FrmWechselrichter(g_dlgMain, LokaleSprache.getText(""), lstBenutzerWR, lstWRDatabase, New PVscout.Artikel.Wechselrichter, objLanguageString)
+        ctlWR = New FrmWechselrichter(g_dlgMain, PVscout.Sprache.Sprache.getText(""), lstBenutzerWR, lstWRDatabase, New PVscout.Artikel.Wechselrichter, objLanguageString)
         ' The dialog saves during its run through these events, so the file is already written
         ' when ShowDialog returns.
         AddHandler ctlWR.schreibeWRInBenutzerDatenbank, AddressOf schreibeBenutzerWRInDB
@@ -171,7 +171,7 @@ Partial Module ModPVscout
         ' g_dlgMain must have an active MDI child here. Only a UserKundendaten control is
         ' reloaded, so it shows the newly taken-over customer.
         If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserKundendaten Then
-            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
+            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).ReloadMe()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenKundendaten(ByVal sender As Object)
@@ -181,7 +181,7 @@ Partial Module ModPVscout
         lst_Kundendaten = Nothing
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Kontakt.Kundendaten)).startDeSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(), lst_Kundendaten)
 
-        ctlKundendaten = New FrmKundendaten(g_dlgMain, LokaleSprache.getText(""), lst_Kundendaten, objLanguageString)
+        ctlKundendaten = New FrmKundendaten(g_dlgMain, PVscout.Sprache.Sprache.getText(""), lst_Kundendaten, objLanguageString)
         ' Writes and the takeover into the project happen through these events while the dialog is
         ' open. The dialog result is not used.
         AddHandler ctlKundendaten.schreibeKundendatenInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenInDB
@@ -225,7 +225,7 @@ Partial Module ModPVscout
         ' g_dlgMain must have an active MDI child here. Only a UserProjektdaten control is
         ' reloaded, so it shows the newly taken-over contact.
         If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserProjektdaten Then
-            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).reload()
+            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).ReloadMe()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenAnsprechpartner(ByVal sender As Object)
@@ -233,7 +233,7 @@ Partial Module ModPVscout
 
         ' The contact list is read when the dialog is created. Only the list-save event and the
         ' takeover event are wired.
-        ctlAnsprechpartner = New FrmAnsprechpartner(g_dlgMain, LokaleSprache.getText(""), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
+        ctlAnsprechpartner = New FrmAnsprechpartner(g_dlgMain, PVscout.Sprache.Sprache.getText(""), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
         AddHandler ctlAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
         AddHandler ctlAnsprechpartner.uebernehmeAnsprechpartner, AddressOf uebernehmeBenutzerAnsprechpartner
         g_dlgMain.AddOwnedForm(ctlAnsprechpartner)
@@ -270,9 +270,9 @@ Partial Module ModPVscout
 #Region "Sortierung der ListView"
     Public Sub saveListViewSortingToSettingsFile(ByVal p_Sorting As Galnelio.Controls.ListViewSorting)
         With g_SettingsApplication
-            .setSorting(p_Sorting)
-            ' saveAll runs after every change, so the sorting is on disk immediately.
-            .saveAll()
+            .SetListViewSortierung(p_Sorting)
+            ' SaveSettings runs after every change, so the sorting is on disk immediately.
+            .SaveSettings()
         End With
     End Sub
 #End Region
@@ -280,9 +280,9 @@ Partial Module ModPVscout
 #Region "Spaltenbreite"
     Public Sub saveListViewColumnWidthToSettingsFile(ByVal p_ListViewColumnWidth As Galnelio.Controls.ListViewColumnWidth)
         With g_SettingsApplication
-            .setColumnWidth(p_ListViewColumnWidth)
-            ' saveAll runs after every change, so each column width is on disk immediately.
-            .saveAll()
+            .SetListViewColumnWidth(p_ListViewColumnWidth)
+            ' SaveSettings runs after every change, so each column width is on disk immediately.
+            .SaveSettings()
         End With
     End Sub
 #End Region

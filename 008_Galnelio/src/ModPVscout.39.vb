@@ -45,7 +45,7 @@ Partial Module ModPVscout
         ' Exact, case-sensitive match on the whole name, so a differing case, extra whitespace or
         ' a suffix not in the list gives False. A name of Nothing also gives False, since the list
         ' holds no Nothing entry.
-        Return SMATripower.Contains(p_Wechselrichter.name)
+        Return SMATripower.Contains(p_Wechselrichter.Bezeichnung)
     End Function
 
     Public Function IstSputnikStandardWechselrichter(p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
@@ -69,7 +69,7 @@ Partial Module ModPVscout
         SputnikStandardWechselrichter.Add("Fronius_Symo-1035")
 
         ' Same exact, case-sensitive name match as the other group check.
-        Return SputnikStandardWechselrichter.Contains(p_Wechselrichter.name)
+        Return SputnikStandardWechselrichter.Contains(p_Wechselrichter.Bezeichnung)
     End Function
 
 End Module
