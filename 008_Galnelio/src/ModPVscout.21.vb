@@ -8,8 +8,14 @@ Partial Public Module ModPVscout
     Private Database_PVModul_PVscout As List(Of Galnelio.Artikel.PVModul)
     Private Database_Modulverteiler As List(Of PVscout.Artikel.Modulverteiler)
     Private Database_Akku As List(Of Galnelio.Artikel.PvSpeicher)
+    ''' <summary>Die Ausgabe für das PV-Forum, die nur die Module des Forums liest; dieses Programm ist sie nicht.</summary>
+    Private Is_TU_PVForum As Boolean = False
 
 #End Region
+
+    Private Sub StartStopwatch()
+        PVScoutLocator.StartStopwatch()
+    End Sub
 
 #Region "Dialoge kennen FrmMain"
 

@@ -55,7 +55,7 @@ Partial Public Module ModPVscout
             'aktualisiert die Farbe der Zeichnung
             g_FarbeinstellungenDachzeichnung.setzeFarbeinstellungen(g_SettingsApplication.ZeichnungHintergrundFarbe1, g_SettingsApplication.ZeichnungBeschriftungsFarbe2, g_SettingsApplication.ZeichnungGitterFarbe4, g_SettingsApplication.ZeichnungVerschattungsFarbe5, g_SettingsApplication.ZeichnungAuswahlFarbe6, g_SettingsApplication.ZeichnungStandardFarbe7, g_SettingsApplication.ZeichnungStandardUmrandungsFarbe8, g_SettingsApplication.ZeichnungGrauDuchsichtigefarbe9, g_SettingsApplication.ZeichnungGuenstigFarbe10)
 
-            ' Colours and settings are applied to the running program before Save(), so the saved
+            ' Colours and settings are applied to the running program before SaveSettings(), so the saved
             ' file matches what is in use.
             uebernehmeProgrammeinstellungen()
             g_SettingsApplication.SaveSettings()
@@ -64,13 +64,13 @@ Partial Public Module ModPVscout
             ' parallel update is switched on. The path check keeps a null path away from
             ' Path.Combine.
             If istNetzwerkbetriebAktiv() Then
-                If Not String.IsNullOrEmpty(g_SettingsApplication.NetzwerkPfad) Then
+                If Not String.IsNullOrEmpty(g_SettingsApplication.PathToCentralDB) Then
                     If g_SettingsApplication.g_Internet0ParallelUpdate16 Then
-                        If Not Directory.Exists(Path.Combine(g_SettingsApplication.NetzwerkPfad, "")) Then
-                            Directory.CreateDirectory(Path.Combine(g_SettingsApplication.NetzwerkPfad, ""))
+                        If Not Directory.Exists(Path.Combine(g_SettingsApplication.PathToCentralDB, "")) Then
+                            Directory.CreateDirectory(Path.Combine(g_SettingsApplication.PathToCentralDB, ""))
                         End If
-                        If Not Directory.Exists(Path.Combine(g_SettingsApplication.NetzwerkPfad, "")) Then
-                            Directory.CreateDirectory(Path.Combine(g_SettingsApplication.NetzwerkPfad, ""))
+                        If Not Directory.Exists(Path.Combine(g_SettingsApplication.PathToCentralDB, "")) Then
+                            Directory.CreateDirectory(Path.Combine(g_SettingsApplication.PathToCentralDB, ""))
                         End If
                     End If
                 End If

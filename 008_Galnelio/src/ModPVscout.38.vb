@@ -50,10 +50,10 @@ Partial Public Module ModPVscout
         ' Without a project, r_filter keeps the value the caller passed in.
         If g_projekt IsNot Nothing Then
             ' Filter anpassen
-            If g_projekt.FilterWechselrichter Is Nothing AndAlso r_lstFiler IsNot Nothing AndAlso g_SettingsApplication IsNot Nothing AndAlso g_SettingsApplication.FilterWechselrichterStandardVerwenden Then
+            If g_projekt.FilterWechselrichter Is Nothing AndAlso r_lstFiler IsNot Nothing AndAlso g_SettingsApplication IsNot Nothing AndAlso g_SettingsApplication.DefaultWRFilterVerwenden Then
                 ' The default filter is applied only when the project has no filter yet and the
                 ' setting enables it, so a user's saved filter is never overwritten here.
-                g_projekt.FilterWechselrichter = r_lstFiler.getFilter(g_SettingsApplication.FilterWechselrichterStandard)
+                g_projekt.FilterWechselrichter = r_lstFiler.getFilter(g_SettingsApplication.DefaultWRFilterName)
             End If
             r_filter = g_projekt.FilterWechselrichter
         End If
@@ -211,7 +211,7 @@ Partial Public Module ModPVscout
         If g_projekt.FilterWechselrichter IsNot Nothing AndAlso g_projekt.FilterWechselrichter.CheckedArtikelnummerListe IsNot Nothing AndAlso g_projekt.FilterWechselrichter.CheckedArtikelnummerListe.Count > 0 Then
 
             For Each WrArtikelnummer In g_projekt.FilterWechselrichter.CheckedArtikelnummerListe
-                lstWRListe.Add(CType(getWRFromDatabase(WrArtikelnummer), PVscout.Artikel.Wechselrichter))
+                lstWRListe.Add(CType(getWechselrichterAusDB(WrArtikelnummer), PVscout.Artikel.Wechselrichter))
             Next
         End If
 
