@@ -317,8 +317,8 @@ Partial Public Module ModPVscout
             g_dlgMain.Close()
         End If
 
-        If (g_dlgProgrammSetting IsNot Nothing) AndAlso Not g_dlgProgrammSetting.IsDisposed Then
-            g_dlgProgrammSetting.Close()
+        If (g_dlgPSetting IsNot Nothing) AndAlso Not g_dlgPSetting.IsDisposed Then
+            g_dlgPSetting.Close()
         End If
 
         ' Processes pending window messages so the closing windows finish before the setup starts.

@@ -33,10 +33,10 @@ Partial Public Module ModPVscout
         ' Every exception is swallowed, so a failure partway can leave g_dlgMain.PVModul already
         ' replaced while the drawing still holds the old module.
         Try
-            If g_MainGUI.MainFrame.getActiveUserDachZeichnung() Is Nothing Then
+            If g_dlgMain.MainFrame.getActiveUserDachZeichnung() Is Nothing Then
                 Exit Sub
             End If
-            If Not TypeOf g_MainGUI.MainFrame.getActiveUserDachZeichnung() Is GUI.PVGenerator.UserDachZeichnung Then
+            If Not TypeOf g_dlgMain.MainFrame.getActiveUserDachZeichnung() Is GUI.PVGenerator.UserDachZeichnung Then
                 Exit Sub
             End If
             ' Guarantees a module object for the comparisons below, so a first selection always
@@ -44,7 +44,7 @@ Partial Public Module ModPVscout
             If g_dlgMain.PVModul Is Nothing Then
                 g_dlgMain.PVModul = New Galnelio.Artikel.PVModul()
             End If
-            user_DachZeichnung = CType(g_MainGUI.MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung)
+            user_DachZeichnung = CType(g_dlgMain.MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung)
 
             With user_DachZeichnung.Zeichnung
                 If .selectedDachelement IsNot Nothing AndAlso .selectedDachelement.Gestell IsNot Nothing AndAlso TypeOf .selectedDachelement.Gestell Is PVscout.Gestellsystem.Welvotia.Garleren Then
@@ -190,11 +190,11 @@ Partial Public Module ModPVscout
                     ' branches, so Count is read in either case.
                     anzahlModule = CInt(IIf(moduleVorhanden, CType(.Dachelement, Galnelio.Dachzeichnung.RoofElemente).ListePVModule.Count, -1))
                     anzahlReihen = CInt(IIf(moduleVorhanden, .AnzahlReihen, -1))
-                    CType(g_MainGUI, FrmMain).setzeStatusLeiste_PVGeneratorinfos(anzahlModule, anzahlReihen, moduleVorhanden)
+                    CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(anzahlModule, anzahlReihen, moduleVorhanden)
 
                     ' Keeps the navigation tree in step with the mounting system, roof type and
                     ' base mounting of the selected element.
-                    GUI.Navigation_Raumauswahl_DachZeichnung.selectGestell(CType(g_MainGUI.MainFrame, Galnelio.Controls.Navigation.UserMainFrame).menuUserDachzeichnung, .selectedDachelement.Gestell, .selectedDachelement.Dachart, CType(.selectedDachelement, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestell)
+                    GUI.Navigation_Raumauswahl_DachZeichnung.selectGestell(CType(g_dlgMain.MainFrame, Galnelio.Controls.Navigation.UserMainFrame).menuUserDachzeichnung, .selectedDachelement.Gestell, .selectedDachelement.Dachart, CType(.selectedDachelement, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestell)
                 End With
             End If
         Catch ex As Exception

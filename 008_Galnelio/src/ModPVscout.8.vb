@@ -152,7 +152,7 @@ Partial Public Module ModPVscout
                     anzEingänge = Math.Max(1, ToInt(lineArray(6), 1))
 
                     If Not String.IsNullOrEmpty(lineArray(7)) Then
-                        WR.Hybrid = ToBool(lineArray(7), False)
+                        WR.Hybrid = ToBoolean(lineArray(7), False)
                     Else
                         WR.Hybrid = False
                     End If
@@ -288,7 +288,7 @@ Partial Public Module ModPVscout
                     WR.TemperaturMax = ToDec(lineArray(32), 999D)
                     WR.TemperaturMin = ToDec(lineArray(33), 0)
                     WR.Aufstellhoehe = ToDec(lineArray(34), 999D)
-                    WR.Aussenaufstellung = ToBool(lineArray(35), True)
+                    WR.Aussenaufstellung = ToBoolean(lineArray(35), True)
 
                     'Technologie
                     If String.IsNullOrEmpty(lineArray(37)) Then
@@ -444,13 +444,13 @@ Partial Public Module ModPVscout
                     End If
 
                     If lineArray.Count() >= 85 AndAlso Not String.IsNullOrEmpty(lineArray(84)) Then
-                        WR.Notstromfaehig = ToBool(lineArray(84), False)
+                        WR.Notstromfaehig = ToBoolean(lineArray(84), False)
                     Else
                         WR.Notstromfaehig = False
                     End If
 
                     If lineArray.Count() >= 86 AndAlso Not String.IsNullOrEmpty(lineArray(85)) Then
-                        WR.SpeicherIntegriert = ToBool(lineArray(85), False)
+                        WR.SpeicherIntegriert = ToBoolean(lineArray(85), False)
                     Else
                         WR.SpeicherIntegriert = False
                     End If
@@ -499,13 +499,13 @@ Partial Public Module ModPVscout
 
             ' The same list is written in both formats to AnalyseObjectPfad and again next to the
             ' source file.
-            Serialize(AnalyseObjectPfad, listWR, Galnelio.Helper.XML.enumSerialisationType.XML, False)
-            Serialize(AnalyseObjectPfad, listWR, Galnelio.Helper.XML.enumSerialisationType.Binary, False)
+            Galnelio.Helper.XML.Serialize(AnalyseObjectPfad, listWR, Galnelio.Helper.XML.enumSerialisationType.XML, False)
+            Galnelio.Helper.XML.Serialize(AnalyseObjectPfad, listWR, Galnelio.Helper.XML.enumSerialisationType.Binary, False)
 
             fi = New IO.FileInfo(ogd.FileName)
 
-            Serialize(fi.Directory.FullName & "", listWR, Galnelio.Helper.XML.enumSerialisationType.XML, False)
-            Serialize(fi.Directory.FullName & "", listWR, Galnelio.Helper.XML.enumSerialisationType.Binary, False)
+            Galnelio.Helper.XML.Serialize(fi.Directory.FullName & "", listWR, Galnelio.Helper.XML.enumSerialisationType.XML, False)
+            Galnelio.Helper.XML.Serialize(fi.Directory.FullName & "", listWR, Galnelio.Helper.XML.enumSerialisationType.Binary, False)
         End If
 
     End Sub

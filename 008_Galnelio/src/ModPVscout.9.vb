@@ -123,6 +123,29 @@ Partial Public Module ModPVscout
         Return False
     End Function
 
+    ''' <summary>
+    ''' Schreibt die Preisliste in der Form p_Typ nach p_Pfad (Ordner oder Datei).
+    ''' </summary>
+    Private Sub saveDbPreiseDatabase(ByVal p_Pfad As String, ByVal p_Liste As List(Of Galnelio.DbPreise), ByVal p_Typ As enumSerialisationType, ByVal p_Ueberschreiben As Boolean)
+        Serialisation(Of List(Of Galnelio.DbPreise)).startSerialize(p_Pfad, p_Liste, p_Typ, p_Ueberschreiben)
+    End Sub
+
+    ''' <summary>
+    ''' Schreibt die Verfügbarkeiten in der Form p_Typ nach p_Pfad (Ordner oder Datei).
+    ''' </summary>
+    Private Sub saveVerfuegbarkeitDatabase(ByVal p_Pfad As String, ByVal p_Liste As List(Of Galnelio.Verfuegbarkeit), ByVal p_Typ As enumSerialisationType, ByVal p_Ueberschreiben As Boolean)
+        Serialisation(Of List(Of Galnelio.Verfuegbarkeit)).startSerialize(p_Pfad, p_Liste, p_Typ, p_Ueberschreiben)
+    End Sub
+
+    ''' <summary>
+    ''' Der Eintrag der Verfügbarkeiten zur Artikelnummer; Nothing, wenn keiner.
+    ''' </summary>
+    Private Function getVerfuegbarkeitByArtikelnummer(ByVal p_Artikelnummer As String) As Galnelio.Verfuegbarkeit
+        Dim l_Liste As List(Of Galnelio.Verfuegbarkeit) = getVerfuegbarkeitDatabase()
+        If l_Liste Is Nothing Then Return Nothing
+        Return l_Liste.Find(Function(v) v IsNot Nothing AndAlso v.Artikelnummer = p_Artikelnummer)
+    End Function
+
     Private Sub CheckArtikelUndDerenPreiseVerfuegbarkeiten()
 
         Dim l_ArtikelListe As List(Of Artikel) = getArtikelFuerCheckPreiseVerfuegbarkeiten()
@@ -249,7 +272,7 @@ Partial Public Module ModPVscout
 
                     Else
 
-                        flager = ToBooleanOrDefault(i_Spalten(2), False)
+                        flager = ToBoolean(i_Spalten(2), False)
 
                     End If
 
@@ -287,8 +310,8 @@ Partial Public Module ModPVscout
         If l_Preise IsNot Nothing Then
             ' Each list is written four times: binary and XML, both in the database folder and in
             ' the source folder.
-            saveDbPreiseDatabase(getDatenbankPfad(), l_Preise, enumSerialisationType.Binaer, False)
-            saveDbPreiseDatabase(getDatenbankPfad(), l_Preise, enumSerialisationType.Xml, False)
+            saveDbPreiseDatabase(getPfadDatabaseInklDirectorySeparatorChar(), l_Preise, enumSerialisationType.Binaer, False)
+            saveDbPreiseDatabase(getPfadDatabaseInklDirectorySeparatorChar(), l_Preise, enumSerialisationType.Xml, False)
             saveDbPreiseDatabase(l_Verzeichnis, l_Preise, enumSerialisationType.Binaer, False)
             saveDbPreiseDatabase(l_Verzeichnis, l_Preise, enumSerialisationType.Xml, False)
 
@@ -296,8 +319,8 @@ Partial Public Module ModPVscout
         End If
 
         If l_Verfuegbarkeiten IsNot Nothing Then
-            saveVerfuegbarkeitDatabase(getDatenbankPfad(), l_Verfuegbarkeiten, enumSerialisationType.Binaer, False)
-            saveVerfuegbarkeitDatabase(getDatenbankPfad(), l_Verfuegbarkeiten, enumSerialisationType.Xml, False)
+            saveVerfuegbarkeitDatabase(getPfadDatabaseInklDirectorySeparatorChar(), l_Verfuegbarkeiten, enumSerialisationType.Binaer, False)
+            saveVerfuegbarkeitDatabase(getPfadDatabaseInklDirectorySeparatorChar(), l_Verfuegbarkeiten, enumSerialisationType.Xml, False)
             saveVerfuegbarkeitDatabase(l_Verzeichnis, l_Verfuegbarkeiten, enumSerialisationType.Binaer, False)
             saveVerfuegbarkeitDatabase(l_Verzeichnis, l_Verfuegbarkeiten, enumSerialisationType.Xml, False)
 

@@ -220,8 +220,8 @@ Partial Public Module ModPVscout
         End While
 
         oStream.Close()
-        SerialisiereObjekt(AkkuDatenbankPfad(), lSpeicher, enumSerialisationType.xml, False)
-        SerialisiereObjekt(AkkuDatenbankPfadLokal(), lSpeicher, enumSerialisationType.binary, False)
+        Galnelio.Helper.XML.Serialize(AkkuDatenbankPfad(), lSpeicher, enumSerialisationType.xml, False)
+        Galnelio.Helper.XML.Serialize(AkkuDatenbankPfadLokal(), lSpeicher, enumSerialisationType.binary, False)
 
         Debug.WriteLine(msg)
 
@@ -237,13 +237,13 @@ Partial Public Module ModPVscout
 
         ModMsgBox.MsgBox(String.Concat(strmsg), MsgBoxStyle.Information)
 
-        SerialisiereObjekt(AkkuDatenbankPfad(), lSpeicher, enumSerialisationType.binary, False)
+        Galnelio.Helper.XML.Serialize(AkkuDatenbankPfad(), lSpeicher, enumSerialisationType.binary, False)
 
         ' The catalogue is also written into the folder of the imported text file.
         oFi = New FileInfo(Dialog.FileName)
 
-        SerialisiereObjekt(Path.Combine(oFi.Directory.FullName, "PvSpeicher.dat"), lSpeicher, enumSerialisationType.binary, False)
-        SerialisiereObjekt(Path.Combine(oFi.Directory.FullName, "PvSpeicher.dat"), lSpeicher, enumSerialisationType.xml, False)
+        Galnelio.Helper.XML.Serialize(Path.Combine(oFi.Directory.FullName, "PvSpeicher.dat"), lSpeicher, enumSerialisationType.binary, False)
+        Galnelio.Helper.XML.Serialize(Path.Combine(oFi.Directory.FullName, "PvSpeicher.dat"), lSpeicher, enumSerialisationType.xml, False)
     End Sub
 
 End Module
