@@ -15,6 +15,9 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Module ModPVscout
 
+    ''' <summary>Das Trennzeichen der Spalten des Artikelexports (wie in seiner Kopfzeile).</summary>
+    Private Const pvscoutEftTrenner As String = ";"
+
     ''' <summary>
     ''' Exportiert die Artikel aller Artikelgruppen in eine CSV-Datei.
     ''' </summary>
