@@ -122,33 +122,33 @@ Partial Public Class FrmMain
 
             ' The banner is removed first so it can be re-added at the front of Controls; this
             ' lets repeated calls reuse the same control.
-            If Me.Controls.Contains(Me.userBanner1) Then
-                Me.Controls.Remove(Me.userBanner1)
+            If Me.Controls.Contains(Me.userBanner) Then
+                Me.Controls.Remove(Me.userBanner)
             End If
 
             ' Without a licensed banner it stays detached, the form height is left unchanged and
             ' no handlers are attached.
             If CBool(Mandant.MandantInfo.Banner) = False Then
-                Me.userBanner1.Dock = DockStyle.None
-                Me.userBanner1.Visible = False
+                Me.userBanner.Dock = DockStyle.None
+                Me.userBanner.Visible = False
                 Exit Sub
             End If
 
-            If Not Me.Controls.Contains(Me.userBanner1) Then
-                Me.Controls.Add(Me.userBanner1)
+            If Not Me.Controls.Contains(Me.userBanner) Then
+                Me.Controls.Add(Me.userBanner)
             End If
 
-            Me.userBanner1.BringToFront()
+            Me.userBanner.BringToFront()
 
 
             If CBool(Mandant.MandantInfo.Banner) = True Then
-                Me.userBanner1.Dock = DockStyle.Top
-                Me.userBanner1.Image = Res.getThemeBanner()
+                Me.userBanner.Dock = DockStyle.Top
+                Me.userBanner.Image = Res.getThemeBanner()
 
                 ' In FBO_Prod the banner stays docked but hidden.
-                Me.userBanner1.Visible = Not (GeneralSetting_1.FBO_Prod = True)
-                If Not Me.userBanner1.Visible Then
-                    Me.userBanner1.BringToFront()
+                Me.userBanner.Visible = Not (GeneralSetting_1.FBO_Prod = True)
+                If Not Me.userBanner.Visible Then
+                    Me.userBanner.BringToFront()
                 End If
 
             End If
@@ -156,14 +156,14 @@ Partial Public Class FrmMain
 #If Not BELLEREX And Not TELNEMEX Then
             ' In these builds the form shrinks by the banner height. For example, a 100 px banner
             ' makes a 700 px form 600 px tall.
-            Me.Height -= Me.userBanner1.Size.Height
+            Me.Height -= Me.userBanner.Size.Height
 #End If
 
             ' The banner was just brought to front, so userBTop1 is raised again to stay ahead of
             ' it.
             Me.userBTop1.BringToFront()
 
-            addHandlers(Me.userBanner1)
+            addHandlers(Me.userBanner)
 
         End Sub
 

@@ -153,21 +153,21 @@ Partial Public Class FrmMain
     End Sub
 
     Public Sub doHistoryPre(ByVal show As Boolean)
-        Me.usrNavHistory.doHistoryPre(show)
+        Me.subNavUserSubNavHistory.doHistoryPre(show)
     End Sub
 
     Public Sub doHistoryNext(ByVal show As Boolean)
-        Me.usrNavHistory.doHistoryNext(show)
+        Me.subNavUserSubNavHistory.doHistoryNext(show)
     End Sub
 
     Private Sub navRegisterkarten_SelectedIDChangedUserMainFrame(ByVal selectedID As String, ByVal p_selectedKey As String, ByVal ctrl As Galnelio.Navigation.IControlUserMainFrame)
         Me.pnlBuild.Refresh()
         RaiseEvent SelectedIDChanged(Me, selectedID)
-        Me.tsslAktuelleRegisterkarte.Text = LanguageManagement.getInstance.getString(p_selectedKey)
+        Me.sINavigationsBereich.Text = LanguageManagement.getInstance.getString(p_selectedKey)
         ' The project name is appended only while a project is open and the shown control asks for
         ' it.
         If Not ModPVscout.aktuellesProjekt Is Nothing AndAlso ModPVscout.istProjektGeoeffnet AndAlso ctrl.zeigeProjektNamen Then
-            Me.tsslAktuelleRegisterkarte.Text &= " - " & ModPVscout.aktuellesProjekt.projektName
+            Me.sINavigationsBereich.Text &= " - " & ModPVscout.aktuellesProjekt.projektName
         End If
         Me.gotoPage(selectedID)
         ' Double buffering is set again on every tab change, right before the full repaint.
@@ -200,22 +200,22 @@ Partial Public Class FrmMain
 
     Public Function isCurrentControlAllowToNavigate(ByVal p_pruefungBeiDzUnternavAuslassen As Boolean) As Boolean
         ' No current dialog, or one that is not an IControlUserMainFrame, never blocks navigation.
-        If Me.usrMainFrame.CurrentMainDialog Is Nothing Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then
             Return True
         End If
 
-        If Not TypeOf Me.usrMainFrame.CurrentMainDialog Is IControlUserMainFrame Then
+        If Not TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is IControlUserMainFrame Then
             Return True
         End If
 
         ' The roof drawing can be left out of the check so its own sub-navigation is not blocked.
-        If TypeOf Me.usrMainFrame.CurrentMainDialog Is GUI.PVGenerator.UserDachZeichnung Then
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             If p_pruefungBeiDzUnternavAuslassen Then
                 Return True
             End If
         End If
 
-        Dim ctrlUMF As IControlUserMainFrame = DirectCast(Me.usrMainFrame.CurrentMainDialog, IControlUserMainFrame)
+        Dim ctrlUMF As IControlUserMainFrame = DirectCast(Me.navUserMainFrameUserContainer.SelectedElement, IControlUserMainFrame)
         If ctrlUMF.isAllowToChangeControl Then
             Return True
         End If
