@@ -73,5 +73,8 @@ Public Class ToolStripMenuItemLanguage
         End Set
     End Property
 
+    ''' <summary>Rahmenart, die der Designer setzt; der Menüpunkt hält sie nur.</summary>
+    Public Property BorderStyle As System.Windows.Forms.Border3DStyle
+
 End Class
 End Namespace

@@ -323,5 +323,10 @@ Public Class UserHelpFrame
         Return False
     End Function
 #End Region
+    ''' <summary>Werte, die der Designer des Hauptfensters setzt; das Control hält sie nur.</summary>
+    Public Property AddControlName As String
+    Public Property DynamicLoading As Boolean
+    Public Property HelpNumber As String
+
 End Class
 End Namespace

@@ -645,5 +645,13 @@ Partial Public Class UserMainFrame
         Set(ByVal value As String)
         End Set
     End Property
+    ''' <summary>Werte, die der Designer des Hauptfensters setzt; das Control hält sie nur.</summary>
+    Public Property AddControlName As String
+    Public Property DynamicLoading As Boolean
+    Public Property ErrorMask As Galnelio.Interface.Forms.MaskType
+    Public Property SelectedTab As Object
+    Public Property StartForm As Object
+    Public Property Tabmenu As Object
+
 End Class
 End Namespace

@@ -293,5 +293,8 @@ Public Class UserSubNavHistory
 
 #End Region
 
+    ''' <summary>Wo der Verlauf aufklappt (vom Designer des Hauptfensters gesetzt).</summary>
+    Public Property PopupMode As PopupModeType
+
 End Class
 End Namespace
