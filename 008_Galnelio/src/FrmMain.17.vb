@@ -43,7 +43,7 @@ Partial Public Class FrmMain
                 Dim miUpdateProgramm As New ToolStripMenuItem
                 miUpdateProgramm.Font = New System.Drawing.Font(p_MenuStrip.Font.FontFamily, p_MenuStrip.Font.Size, FontStyle.Regular)
                 miUpdateProgramm.Name = "miUpdateProgramm"
-                miUpdateProgramm.Text = String.Format(LanguageManagement.getInstance.getString("InternetUpdateProgramm"), Application.ProductVersion, newProgrammVersion.ToString)
+                miUpdateProgramm.Text = String.Format(Global.PVscout.Sprache.Sprache.getText("InternetUpdateProgramm"), Application.ProductVersion, newProgrammVersion.ToString)
                 ' Tag carries the new version string, which miUpdateProgramm_Click hands to the
                 ' updater.
                 miUpdateProgramm.Tag = newProgrammVersion.ToString
@@ -55,7 +55,7 @@ Partial Public Class FrmMain
                 Dim miUpdateDatenbank As New ToolStripMenuItem
                 miUpdateDatenbank.Font = New System.Drawing.Font(p_MenuStrip.Font.FontFamily, p_MenuStrip.Font.Size, FontStyle.Regular)
                 miUpdateDatenbank.Name = "miUpdateDaten"
-                miUpdateDatenbank.Text = LanguageManagement.getInstance.getString("InternetUpdateDatenbank")
+                miUpdateDatenbank.Text = Global.PVscout.Sprache.Sprache.getText("InternetUpdateDatenbank")
                 AddHandler miUpdateDatenbank.Click, AddressOf miUpdateDatenbank_Click
                 Me.miUpdate.DropDownItems.AddRange(New ToolStripItem() {miUpdateDatenbank})
             End If
@@ -64,7 +64,7 @@ Partial Public Class FrmMain
                 Dim miUpdateStandorte As New ToolStripMenuItem
                 miUpdateStandorte.Font = New System.Drawing.Font(p_MenuStrip.Font.FontFamily, p_MenuStrip.Font.Size, FontStyle.Regular)
                 miUpdateStandorte.Name = "miUpdateDaten"
-                miUpdateStandorte.Text = String.Format(LanguageManagement.getInstance.getString("hasNewStandortOnline"), anzahlNeueStandorte)
+                miUpdateStandorte.Text = String.Format(Global.PVscout.Sprache.Sprache.getText("hasNewStandortOnline"), anzahlNeueStandorte)
                 AddHandler miUpdateStandorte.Click, AddressOf miUpdateStandorte_Click
                 Me.miUpdate.DropDownItems.AddRange(New ToolStripItem() {miUpdateStandorte})
             End If
@@ -73,7 +73,7 @@ Partial Public Class FrmMain
 
             ' Answering Yes starts one update run covering every kind found. No skips it, but the
             ' menu items stay available.
-            If ModMsgBox.MsgBox(LanguageManagement.getInstance.getString("InternetUpdateRessourceAktualisieren"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, LanguageManagement.getInstance.getString("InternetUpdate"), 3, 9999, 0) = MsgBoxResult.Yes Then
+            If ModMsgBox.MsgBox(Global.PVscout.Sprache.Sprache.getText("InternetUpdateRessourceAktualisieren"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Global.PVscout.Sprache.Sprache.getText("InternetUpdate"), 3, 9999, 0) = MsgBoxResult.Yes Then
                 ModPVscout.InternetUpdateStarten(Me, hasNewProgramm, newProgrammVersion.ToString, hasNewDatenbank, hasNewStandortOnline)
             End If
         Else
@@ -107,15 +107,15 @@ Partial Public Class FrmMain
             If Not NavigationsItem Is Nothing Then
                 ' With no group and no parent, the item becomes a main menu entry and opens its
                 ' own tab group, named after its control.
-                If (NavigationsItem.menuePunkt1 Is Nothing OrElse NavigationsItem.menuePunkt1.Equals(String.Empty)) AndAlso (NavigationsItem.menuePunkt2 Is Nothing OrElse NavigationsItem.menuePunkt2.Equals(String.Empty)) Then
-                    Me.addNavigationsItem(NavigationsItem.menuePunktNamenKey, NavigationsItem.menuePunktNamenControlNamen, NavigationsItem.istDialog, "", "")
+                If (NavigationsItem.groupName Is Nothing OrElse NavigationsItem.groupName.Equals(String.Empty)) AndAlso (NavigationsItem.parentNameSecondLevelCtrl Is Nothing OrElse NavigationsItem.parentNameSecondLevelCtrl.Equals(String.Empty)) Then
+                    Me.addNavigationsItem(NavigationsItem.ctrlTextKey, NavigationsItem.ctrlName, NavigationsItem.isDialog, "", "")
                 Else
                     ' If only menuePunkt2 is set, menuePunkt1 passes as an empty group name, and
                     ' addNavigationsItem then treats the item as a main menu entry.
-                    If Not NavigationsItem.menuePunkt2 Is Nothing AndAlso Not NavigationsItem.menuePunkt2.Equals(String.Empty) Then
-                        Me.addNavigationsItem(NavigationsItem.menuePunktNamenKey, NavigationsItem.menuePunktNamenControlNamen, NavigationsItem.istDialog, NavigationsItem.menuePunkt1, NavigationsItem.menuePunkt2)
+                    If Not NavigationsItem.parentNameSecondLevelCtrl Is Nothing AndAlso Not NavigationsItem.parentNameSecondLevelCtrl.Equals(String.Empty) Then
+                        Me.addNavigationsItem(NavigationsItem.ctrlTextKey, NavigationsItem.ctrlName, NavigationsItem.isDialog, NavigationsItem.groupName, NavigationsItem.parentNameSecondLevelCtrl)
                     Else
-                        Me.addNavigationsItem(NavigationsItem.menuePunktNamenKey, NavigationsItem.menuePunktNamenControlNamen, NavigationsItem.istDialog, NavigationsItem.menuePunkt1, "")
+                        Me.addNavigationsItem(NavigationsItem.ctrlTextKey, NavigationsItem.ctrlName, NavigationsItem.isDialog, NavigationsItem.groupName, "")
                     End If
                 End If
             End If
@@ -163,7 +163,7 @@ Partial Public Class FrmMain
     Private Sub navRegisterkarten_SelectedIDChangedUserMainFrame(ByVal selectedID As String, ByVal p_selectedKey As String, ByVal ctrl As Galnelio.Navigation.IControlUserMainFrame)
         Me.pnlBuild.Refresh()
         RaiseEvent SelectedIDChanged(Me, selectedID)
-        Me.sINavigationsBereich.Text = LanguageManagement.getInstance.getString(p_selectedKey)
+        Me.sINavigationsBereich.Text = Global.PVscout.Sprache.Sprache.getText(p_selectedKey)
         ' The project name is appended only while a project is open and the shown control asks for
         ' it.
         If Not ModPVscout.aktuellesProjekt Is Nothing AndAlso ModPVscout.istProjektGeoeffnet AndAlso ctrl.zeigeProjektNamen Then
@@ -216,7 +216,7 @@ Partial Public Class FrmMain
         End If
 
         Dim ctrlUMF As IControlUserMainFrame = DirectCast(Me.navUserMainFrameUserContainer.SelectedElement, IControlUserMainFrame)
-        If ctrlUMF.isAllowToChangeControl Then
+        If ctrlUMF.allowToNavigate() Then
             Return True
         End If
 
@@ -230,7 +230,7 @@ Partial Public Class FrmMain
         ' Navigation errors are written to the console and not rethrown, so callers cannot tell
         ' whether the page changed.
         Try
-            Me.navRegisterkarten.Goto1(str, p_VonHistory)
+            Me.navUserSubNavContainer.Aktivate(str, p_VonHistory)
         Catch ex As Exception
             Console.WriteLine("Failure: gotoId")
         End Try

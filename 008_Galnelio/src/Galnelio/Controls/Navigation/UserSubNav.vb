@@ -3,7 +3,7 @@ Public Class UserSubNav
 
     Public Event eventSetVisibleScrollSubNav(ByVal e As EventArgs, ByVal visible As Boolean)
 
-    Private m_UserSubNavItemGroups As List(Of UserSubNavItemGroup)
+    Private m_UserSubNavItemGroups As New List(Of UserSubNavItemGroup)
     Private m_SelectedGroup As UserSubNavItemGroup
 
     Public ReadOnly Property UserSubNavItemGroups() As List(Of UserSubNavItemGroup)
