@@ -128,4 +128,28 @@ Partial Public Class FrmMsgBox
         FlashWindowEx(fInfoCl)
     End Sub
 
+    Public Sub New(p_parentForm As Form, p_prompt As String, p_msgBoxStyle As MsgBoxStyle, p_title As String, Optional p_TimeToClose_sec As Integer = 0)
+        MyBase.New(p_parentForm, p_prompt, p_msgBoxStyle, p_title, p_TimeToClose_sec)
+    End Sub
+
+    ''' <summary>Aufbau für FlashWindowEx (user32).</summary>
+    <StructLayout(LayoutKind.Sequential)>
+    Private Structure FLASHWINFO
+        Public cbSize As UInt32
+        Public hwnd As IntPtr
+        Public dwFlags As UInt32
+        Public uCount As UInt32
+        Public dwTimeout As UInt32
+    End Structure
+
+    <DllImport("user32.dll", EntryPoint:="FlashWindowEx")>
+    Private Shared Function FlashWindowExUser32(ByRef pwfi As FLASHWINFO) As <MarshalAs(UnmanagedType.Bool)> Boolean
+    End Function
+
+    ''' <summary>Lässt das Fenster in der Taskleiste blinken; user32 gibt es nur unter Windows, sonst blinkt nichts.</summary>
+    Private Shared Function FlashWindowEx(ByRef pwfi As FLASHWINFO) As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return False
+        Return FlashWindowExUser32(pwfi)
+    End Function
+
 End Class

@@ -73,4 +73,7 @@ Partial Public Class FrmMsgBoxTimer
         ' YES
         m_strMsgBoxButton_YES = Sprache.getText("84108")
     End Sub
+    Public Sub New(p_parentForm As Form, p_prompt As String, p_msgBoxStyle As MsgBoxStyle, p_title As String, p_TimeToClose_sec As Integer)
+        MyBase.New(p_parentForm, p_prompt, p_msgBoxStyle, p_title, p_TimeToClose_sec)
+    End Sub
 End Class
