@@ -54,7 +54,7 @@ Partial Public Class FrmMain : Inherits Form
 
         Dim retVal As Boolean
 
-        Dim testFilename As String = IO.Path.Combine(GetPfadStammdaten(), p_Filename)
+        Dim testFilename As String = System.IO.Path.Combine(GetPfadStammdaten(), p_Filename)
 
         Try
             ' A missing file gives False without testing the folder. After an exception retVal

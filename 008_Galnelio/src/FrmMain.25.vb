@@ -191,7 +191,7 @@ Partial Public Class FrmMain
             DatenbankenNeuLaden()
         End If
         ' A new project is always created, whether or not a reload took place.
-        NeuesProjektAnlegen()
+        RaiseEvent neuesProjektAnlegen(Me)
     End Sub
 
     ''' <summary>
