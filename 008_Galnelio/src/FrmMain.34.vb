@@ -18,7 +18,7 @@ Partial Class FrmMain
 
         ' The flag picks the drawing style. Both styles skip zero-sized boxes and draw the same
         ' triangles.
-        If UserPropertiesGlobal.NeueDarstellung Then
+        If ModStyleVerwaltung.PVscout20Design() Then
             CreateScrollerBilderNew(p_ColPfeilOben, p_ColPfeilUnten)
         Else
             CreateScrollerBilderOld(p_ColPfeilOben, p_ColPfeilUnten)
@@ -48,8 +48,8 @@ Partial Class FrmMain
 
         ' A Bitmap cannot be created with a zero width or height, so an empty box keeps its old
         ' image.
-        If Me.picScrollerNachOben.Width > 0 And Me.picScrollerNachOben.Height > 0 Then
-            PfeilNachOben = New Bitmap(Me.picScrollerNachOben.Width, Me.picScrollerNachOben.Height)
+        If Me.picScrollerNachRechtsNavUserSubNavContainer.Width > 0 And Me.picScrollerNachRechtsNavUserSubNavContainer.Height > 0 Then
+            PfeilNachOben = New Bitmap(Me.picScrollerNachRechtsNavUserSubNavContainer.Width, Me.picScrollerNachRechtsNavUserSubNavContainer.Height)
             PfeilObenGraph = Graphics.FromImage(PfeilNachOben)
             PfeilObenGraph.Clear(Me.BackColor)
 
@@ -65,13 +65,13 @@ Partial Class FrmMain
             PfeilObenGraph.DrawLine(New Pen(Randfarbe), PfeilObenPoints(0), PfeilObenPoints(1))
             PfeilObenGraph.DrawLine(New Pen(Randfarbe), PfeilObenPoints(1), PfeilObenPoints(2))
             PfeilObenGraph.DrawLine(New Pen(Randfarbe), PfeilObenPoints(2), PfeilObenPoints(0))
-            Me.picScrollerNachOben.Image = PfeilNachOben
+            Me.picScrollerNachRechtsNavUserSubNavContainer.Image = PfeilNachOben
         End If
 
-        If Me.picScrollerNachUnten.Width > 0 And Me.picScrollerNachUnten.Height > 0 Then
-            PfeilNachUnten = New Bitmap(Me.picScrollerNachUnten.Width, Me.picScrollerNachUnten.Height)
+        If Me.picScrollerNachLinksNavUserSubNavContainer.Width > 0 And Me.picScrollerNachLinksNavUserSubNavContainer.Height > 0 Then
+            PfeilNachUnten = New Bitmap(Me.picScrollerNachLinksNavUserSubNavContainer.Width, Me.picScrollerNachLinksNavUserSubNavContainer.Height)
             PfeilUntenGraph = Graphics.FromImage(PfeilNachUnten)
-            PfeilUntenGraph.Clear(Me.picScrollerNachUnten.BackColor)
+            PfeilUntenGraph.Clear(Me.picScrollerNachLinksNavUserSubNavContainer.BackColor)
 
             PfeilUntenPoints = New PointF(2) {}
             ' This is the mirrored triangle. For 20 x 16 the points are (1,7), (17,0) and (17,13),
@@ -84,7 +84,7 @@ Partial Class FrmMain
             PfeilUntenGraph.DrawLine(New Pen(Randfarbe), PfeilUntenPoints(0), PfeilUntenPoints(1))
             PfeilUntenGraph.DrawLine(New Pen(Randfarbe), PfeilUntenPoints(1), PfeilUntenPoints(2))
             PfeilUntenGraph.DrawLine(New Pen(Randfarbe), PfeilUntenPoints(2), PfeilUntenPoints(0))
-            Me.picScrollerNachUnten.Image = PfeilNachUnten
+            Me.picScrollerNachLinksNavUserSubNavContainer.Image = PfeilNachUnten
         End If
 
     End Sub
@@ -105,11 +105,11 @@ Partial Class FrmMain
         ' the old colours.
         If Me.Width = 0 Or Me.Height = 0 Then Return
 
-        If Me.picScrollerNachOben.Width > 0 And Me.picScrollerNachOben.Height > 0 Then
+        If Me.picScrollerNachRechtsNavUserSubNavContainer.Width > 0 And Me.picScrollerNachRechtsNavUserSubNavContainer.Height > 0 Then
             'Neue Grafiken anlegen
-            PfeilNachOben = New Bitmap(Me.picScrollerNachOben.Width, Me.picScrollerNachOben.Height)
+            PfeilNachOben = New Bitmap(Me.picScrollerNachRechtsNavUserSubNavContainer.Width, Me.picScrollerNachRechtsNavUserSubNavContainer.Height)
             PfeilObenGraph = Graphics.FromImage(PfeilNachOben)
-            PfeilObenGraph.Clear(Me.picScrollerNachOben.BackColor)
+            PfeilObenGraph.Clear(Me.picScrollerNachRechtsNavUserSubNavContainer.BackColor)
 
             PfeilObenPoints = New PointF(2) {}
             PfeilObenPoints(0) = New PointF(1, CType(PfeilNachOben.Height - 3, Single))
@@ -120,13 +120,13 @@ Partial Class FrmMain
             PfeilObenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilObenPoints(0), PfeilObenPoints(1))
             PfeilObenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilObenPoints(1), PfeilObenPoints(2))
             PfeilObenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilObenPoints(2), PfeilObenPoints(0))
-            Me.picScrollerNachOben.Image = PfeilNachOben
+            Me.picScrollerNachRechtsNavUserSubNavContainer.Image = PfeilNachOben
         End If
 
-        If Me.picScrollerNachUnten.Width > 0 And Me.picScrollerNachUnten.Height > 0 Then
-            PfeilNachUnten = New Bitmap(Me.picScrollerNachUnten.Width, Me.picScrollerNachUnten.Height)
+        If Me.picScrollerNachLinksNavUserSubNavContainer.Width > 0 And Me.picScrollerNachLinksNavUserSubNavContainer.Height > 0 Then
+            PfeilNachUnten = New Bitmap(Me.picScrollerNachLinksNavUserSubNavContainer.Width, Me.picScrollerNachLinksNavUserSubNavContainer.Height)
             PfeilUntenGraph = Graphics.FromImage(PfeilNachUnten)
-            PfeilUntenGraph.Clear(Me.picScrollerNachUnten.BackColor)
+            PfeilUntenGraph.Clear(Me.picScrollerNachLinksNavUserSubNavContainer.BackColor)
 
             PfeilUntenPoints = New PointF(2) {}
             PfeilUntenPoints(0) = New PointF(1, CType(PfeilNachUnten.Height / 2 - 1, Single))
@@ -137,11 +137,11 @@ Partial Class FrmMain
             PfeilUntenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilUntenPoints(0), PfeilUntenPoints(1))
             PfeilUntenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilUntenPoints(1), PfeilUntenPoints(2))
             PfeilUntenGraph.DrawLine(New Pen(FarbschemaGlobal.Weiss), PfeilUntenPoints(2), PfeilUntenPoints(0))
-            Me.picScrollerNachUnten.Image = PfeilNachUnten
+            Me.picScrollerNachLinksNavUserSubNavContainer.Image = PfeilNachUnten
         End If
 
-        NlogCount(Me.picScrollerNachUnten, "Falsche Bedingung CreateScrollerBilder!")
-        NlogCount(Me.picScrollerNachOben, "Falsche Bedingung CreateScrollerBilder!")
+        NlogCount(Me.picScrollerNachLinksNavUserSubNavContainer, "Falsche Bedingung CreateScrollerBilder!")
+        NlogCount(Me.picScrollerNachRechtsNavUserSubNavContainer, "Falsche Bedingung CreateScrollerBilder!")
     End Sub
 
 
