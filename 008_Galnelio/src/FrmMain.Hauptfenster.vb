@@ -181,6 +181,27 @@ Partial Public Class FrmMain
         Me.navUserSubNavContainer = New Galnelio.Controls.Navigation.UserSubNav()
         Me.navUserSubNavContainer.Name = "navUserSubNavContainer"
         Me.navUserSubNavContainer.Dock = DockStyle.Top
+        ' Pfeile zum Blättern der Unternavigation; UserSubNav meldet, wann sie gebraucht werden.
+        Me.panPicScroller = New Galnelio.Controls.Panel()
+        Me.panPicScroller.Dock = DockStyle.Right
+        Me.panPicScroller.Width = 36
+        Me.panPicScroller.Visible = False
+        Me.picScrollerNachLinksNavUserSubNavContainer = New Galnelio.Controls.PictureBox()
+        Me.picScrollerNachLinksNavUserSubNavContainer.Dock = DockStyle.Left
+        Me.picScrollerNachLinksNavUserSubNavContainer.Width = 18
+        Me.picScrollerNachRechtsNavUserSubNavContainer = New Galnelio.Controls.PictureBox()
+        Me.picScrollerNachRechtsNavUserSubNavContainer.Dock = DockStyle.Right
+        Me.picScrollerNachRechtsNavUserSubNavContainer.Width = 18
+        Me.panPicScroller.Controls.Add(Me.picScrollerNachLinksNavUserSubNavContainer)
+        Me.panPicScroller.Controls.Add(Me.picScrollerNachRechtsNavUserSubNavContainer)
+        Me.navUserSubNavContainer.Controls.Add(Me.panPicScroller)
+        AddHandler Me.picScrollerNachLinksNavUserSubNavContainer.Click, AddressOf picScrollerNachLinksNavUserSubNavContainer_Click
+        AddHandler Me.picScrollerNachLinksNavUserSubNavContainer.MouseEnter, AddressOf picScrollerNachLinksNavUserSubNavContainer_MouseEnter
+        AddHandler Me.picScrollerNachLinksNavUserSubNavContainer.MouseLeave, AddressOf picScrollerNachLinksNavUserSubNavContainer_MouseLeave
+        AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.Click, AddressOf picScrollerNachRechtsNavUserSubNavContainer_Click
+        AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseEnter, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseEnter
+        AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseLeave, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseLeave
+        AddHandler Me.navUserSubNavContainer.eventSetVisibleScrollSubNav, AddressOf navUserSubNavContainer_eventSetVisibleScrollSubNav
         Me.navUserHelpFrameUserContainer = New Galnelio.Controls.Navigation.UserHelpFrame()
         Me.navUserHelpFrameUserContainer.Name = "navUserHelpFrameUserContainer"
         Me.navUserHelpFrameUserContainer.Dock = DockStyle.Right
@@ -294,6 +315,12 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "Schritte öffnen"
+
+    ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
+    Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)
+        Me.panPicScroller.Visible = p_visible
+    End Sub
+
 
     ''' <summary>Zeigt die Maske p_ctrlName im Inhaltsbereich.</summary>
     Public Sub ShowUserCtrl(ByVal p_ctrlName As String, ByVal p_VonHistory As Boolean)
