@@ -129,6 +129,13 @@ Partial Public Class ToolStripMenuItemLanguageEntry
 
         Private m_ParentMenu, m_CultureInfo As Object
 
+        ''' <summary>Eintrag für p_CultureInfo im Sprachmenü p_ParentMenu; ein Klick wechselt dorthin.</summary>
+        Public Sub New(ByVal p_ParentMenu As ToolStripMenuItemLanguageEntry, ByVal p_CultureInfo As Global.System.Globalization.CultureInfo)
+            Me.ParentMenu = p_ParentMenu
+            Me.CultureInfo = p_CultureInfo
+            AddHandler Me.Click, AddressOf MenuItemLanguage_Click
+        End Sub
+
         <Browsable(False)> _
         Public Overrides Property Text() As String
             Get
