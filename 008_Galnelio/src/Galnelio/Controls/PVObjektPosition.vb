@@ -150,7 +150,7 @@ Partial Public Class PVObjektPosition
             Me.labX.setBackColorTextbox(Style.Color.Textbox.getTextBoxErrorBackColor())
             bResult = False
         Else
-            Me.labX.setMyBaseBackColor(Style.Color.SubNav.getSubNavBackColor)
+            Me.labX.txtValue.setMyBaseBackColor(Style.Color.SubNav.getSubNavBackColor)
         End If
 
         If System.String.IsNullOrEmpty(Me.labY.Text) Then
@@ -160,7 +160,7 @@ Partial Public Class PVObjektPosition
             Me.labY.setBackColorTextbox(Style.Color.Textbox.getTextBoxErrorBackColor())
             bResult = False
         Else
-            Me.labY.setMyBaseBackColor(Style.Color.SubNav.getSubNavBackColor)
+            Me.labY.txtValue.setMyBaseBackColor(Style.Color.SubNav.getSubNavBackColor)
         End If
 
         Return bResult

@@ -204,6 +204,14 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>
+        ''' Textschlüssel des Steuerelements selbst, den der Designer setzt; die Texte zeigen die
+        ''' Beschriftungen über TextKeyDescription und TextUnit.
+        ''' </summary>
+        <System.ComponentModel.Category("Galnelio")> _
+        <System.ComponentModel.Browsable(True)> _
+        Public Property TextKey As String
+
         <System.ComponentModel.Category("Galnelio")> _
             <System.ComponentModel.Browsable(True)> _
            <System.ComponentModel.DefaultValue(GetType(Globals.Enums.Maske), "Text")> _

@@ -101,7 +101,7 @@ Public Class UnitConverterContextMenuStrip
         End If
 
         Dim l_nameMenue As String()
-        Dim l_Menue As ToolStripButton
+        Dim l_Menue As System.Windows.Forms.ToolStripButton
         Dim ctrlItem As Object = False
         For Each p_unit As KeyValuePair(Of Typ.Unit, Decimal) In Me.m_UnitConverter.Units
 
@@ -130,7 +130,7 @@ Public Class UnitConverterContextMenuStrip
             Else
                 ' A value of -1 marks a separator entry rather than a selectable unit.
                 If (p_unit.Value <> -1) Then
-                    l_Menue = New ToolStripButton(l_NameMenueStrip)
+                    l_Menue = New System.Windows.Forms.ToolStripButton(l_NameMenueStrip)
                     ' The initial mark comes from DisplayUnit at construction time. Later changes
                     ' need checkUnit.
                     l_Menue.Checked = Unit.Equals(p_unit.Key, Me.m_UnitConverter.DisplayUnit)
@@ -152,11 +152,11 @@ Public Class UnitConverterContextMenuStrip
         Dim l_EnumeratorOfToolStripItem As System.Collections.IEnumerator = Me.Items.GetEnumerator()
 
         Dim l_currentUnit As Unit
-        Dim l_btn As ToolStripButton
+        Dim l_btn As System.Windows.Forms.ToolStripButton
         Dim l_TSI As ToolStripItem
         While l_EnumeratorOfToolStripItem.MoveNext()
             l_TSI = CType(l_EnumeratorOfToolStripItem.Current, ToolStripItem)
-            l_btn = TryCast(l_TSI, ToolStripButton)
+            l_btn = TryCast(l_TSI, System.Windows.Forms.ToolStripButton)
 
             If (l_btn IsNot Nothing) Then
                 If (l_btn.Tag IsNot Nothing) Then
@@ -179,18 +179,18 @@ Public Class UnitConverterContextMenuStrip
     End Sub
 
 
-    Private Sub checkButton(ByRef r_btn As ToolStripButton)
+    Private Sub checkButton(ByRef r_btn As System.Windows.Forms.ToolStripButton)
         If (r_btn Is Nothing) Then
             Return
         End If
 
         Dim l_EnumeratorOfToolStripItem As System.Collections.IEnumerator = Me.Items.GetEnumerator()
 
-        Dim l_btn As ToolStripButton
+        Dim l_btn As System.Windows.Forms.ToolStripButton
         Dim l_TSI As ToolStripItem
         While l_EnumeratorOfToolStripItem.MoveNext()
             l_TSI = CType(l_EnumeratorOfToolStripItem.Current, ToolStripItem)
-            l_btn = TryCast(l_TSI, ToolStripButton)
+            l_btn = TryCast(l_TSI, System.Windows.Forms.ToolStripButton)
 
             If (l_btn IsNot Nothing) Then
                 ' This compares references, so only the clicked button stays checked.
@@ -200,7 +200,7 @@ Public Class UnitConverterContextMenuStrip
     End Sub
 
     Private Sub handleUnitChangeClick(ByVal sender As Object, ByVal e As EventArgs)
-        Dim l_btn As ToolStripButton = TryCast(sender, ToolStripButton)
+        Dim l_btn As System.Windows.Forms.ToolStripButton = TryCast(sender, System.Windows.Forms.ToolStripButton)
 
         If (l_btn IsNot Nothing) Then
             Dim l_unit As Unit
