@@ -159,11 +159,11 @@ Partial Public Class Projekt
 		If m_DruckAuswahl Is Nothing Then
 			m_DruckAuswahl = New DruckAuswahl
 		End If
-		m_DruckAuswahl.setAuswahlAusdruck(p_Name, p_Drucken)
+		m_DruckAuswahl.setAuswahl(p_Name, p_Drucken)
 	End Sub
 	Public Function getAuswahlAusdruck(p_Name As DruckAuswahl.enumWasIstZuDrucken) As Boolean
 		' Without any selection, every section counts as not to be printed.
 		If m_DruckAuswahl Is Nothing Then Return False
-		Return m_DruckAuswahl.getAuswahlAusdruck(p_Name)
+		Return m_DruckAuswahl.getAuswahl(p_Name)
 	End Function
 End Class
