@@ -389,4 +389,22 @@ Partial Class FrmAnsprechpartner
 
     End Sub
 
+    Friend WithEvents lsvAnsprechpartner As Galnelio.Controls.ListView
+    Friend WithEvents lsvCopy As Galnelio.Controls.ListView
+    Friend WithEvents txtFahrtkosten As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtAnsprechpartner As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtFahrtkostenCredit As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtFAX As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtTelefon As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents BtnAnsprechpartnerDel As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnEditSave As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnEditUndo As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnCancel As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnEditCancel As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnExport As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents lsvImportExport As Galnelio.Controls.ListView
+    Friend WithEvents BtnImport As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnAnsprechpartnerEdit As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnAnsprechpartnerNeu As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents BtnOk As Galnelio.Controls.ButtonLanguage
 End Class

@@ -580,4 +580,31 @@ Partial Class FrmKundendaten
 
     End Sub
 
+    Friend WithEvents ListView1 As Galnelio.Controls.ListView
+    Friend WithEvents ListBoxAnlagenDetails As Galnelio.Controls.ListView
+    Friend WithEvents tbLand As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbOrt As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbStr As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbEmpfaenger1 As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbPLZ As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbEmpfaenger2 As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbTelefon As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbFax As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbEmail As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbMobil As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents btnAbbrechen As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnVorgaengeBearbeiten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnSpeichern As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnVorgaengeAnzeigen As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnExport As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnImport As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents lvImport As Galnelio.Controls.ListView
+    Friend WithEvents btnVorgaenge As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnLoeschen As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnBearbeiten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnNeu As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnKopieren As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents tbBestellNr As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbAnrede As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbName As Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

@@ -3,7 +3,7 @@ Imports Galnelio.Werkzeuge.StringZeug
 Imports Galnelio.Forms.Controls.ToolstripControls
 Imports System.IO.File
 
-Namespace Galnelio.Kontakt
+Namespace Global
 
 Partial Public Class FrmKundendaten
     Inherits FrmDatabase

@@ -65,6 +65,14 @@ Namespace Galnelio.Standort
             End Set
         End Property
 
+        Public Function getBreitengrad_Grad() As Single
+            Return m_GeoBreite_grad
+        End Function
+
+        Public Function getLaengengrad_Grad() As Single
+            Return m_GeoLaenge_grad
+        End Function
+
         Public ReadOnly Property IDKomplett() As String
             Get
                 Return m_IDKomplett

@@ -1,5 +1,5 @@
 Imports Galnelio.Standort.Typ
-Namespace Galnelio.Standort
+Namespace Global
 Partial Public Class UserStandort
     Inherits Galnelio.UserControl
     Implements Galnelio.Navigation.IControlUserMainFrame
