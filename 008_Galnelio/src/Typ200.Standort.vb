@@ -16,14 +16,14 @@ Partial Public Class UserStandort
         ModPVscout.m_Euro = False
         ' The list is cleared first so that switching country replaces the entries rather than
         ' appending to them.
-        cmb_Gelaendekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each gk As Gelaendekategorie In EinstellungenBerechnungsParameter.Gelaendekategorien_IT
-            cmb_Gelaendekategorie.Items.Add(gk)
+            comboGelaendekategorie.Items.Add(gk)
         Next
-        If cmb_Gelaendekategorie.Items.Count > 0 Then
+        If comboGelaendekategorie.Items.Count > 0 Then
             ' This only runs when the country list has entries, so an empty list leaves no
             ' selection instead of throwing on index 0.
-            cmb_Gelaendekategorie.SelectedIndex = 0
+            comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
         pic_GK_II.Text = ""
@@ -41,12 +41,12 @@ Partial Public Class UserStandort
 
     Private Sub init_GK_CZ()
         ModPVscout.m_Euro = False
-        cmb_Gelaendekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each gk As Gelaendekategorie In EinstellungenBerechnungsParameter.Gelaendekategorien_CZ
-            cmb_Gelaendekategorie.Items.Add(gk)
+            comboGelaendekategorie.Items.Add(gk)
         Next
-        If cmb_Gelaendekategorie.Items.Count > 0 Then
-            cmb_Gelaendekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
         pic_GK_I.Text = ""
@@ -62,12 +62,12 @@ Partial Public Class UserStandort
 
     Private Sub init_GK_EUR()
         ModPVscout.m_Euro = True
-        cmb_Gelaendekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each gk As Gelaendekategorie In EinstellungenBerechnungsParameter.Gelaendekategorien_EUR
-            cmb_Gelaendekategorie.Items.Add(gk)
+            comboGelaendekategorie.Items.Add(gk)
         Next
-        If cmb_Gelaendekategorie.Items.Count > 0 Then
-            cmb_Gelaendekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
         pic_GK_I.Text = ""
@@ -83,12 +83,12 @@ Partial Public Class UserStandort
 
     Private Sub init_GK_FR()
         ModPVscout.m_Euro = False
-        cmb_Gelaendekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each gk As Gelaendekategorie In EinstellungenBerechnungsParameter.Gelaendekategorien_FR
-            cmb_Gelaendekategorie.Items.Add(gk)
+            comboGelaendekategorie.Items.Add(gk)
         Next
-        If cmb_Gelaendekategorie.Items.Count > 0 Then
-            cmb_Gelaendekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
         pic_GK_I.Text = ""
@@ -104,12 +104,12 @@ Partial Public Class UserStandort
 
     Private Sub init_GK_ES()
         ModPVscout.m_Euro = False
-        cmb_Gelaendekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each gk As Gelaendekategorie In EinstellungenBerechnungsParameter.Gelaendekategorien_ES
-            cmb_Gelaendekategorie.Items.Add(gk)
+            comboGelaendekategorie.Items.Add(gk)
         Next
-        If cmb_Gelaendekategorie.Items.Count > 0 Then
-            cmb_Gelaendekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
         pic_GK_I.Text = ""

@@ -217,4 +217,15 @@ Partial Public Class UserStandort
 
     End Sub
 
+    ''' <summary>
+    ''' Ohne Wert leert es die Liste der Zonen-Auswahl, mit Wert hängt es den Wert an.
+    ''' </summary>
+    Private Sub fixCombo(ByVal p_Items As System.Windows.Forms.ComboBox.ObjectCollection, Optional ByVal p_Wert As Object = Nothing)
+        If p_Wert Is Nothing Then
+            p_Items.Clear()
+        Else
+            p_Items.Add(p_Wert)
+        End If
+    End Sub
+
 End Class

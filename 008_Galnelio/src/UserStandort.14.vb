@@ -15,15 +15,15 @@ Partial Public Class UserStandort
 	''' </summary>
 	Private Sub init_SZ_WZ_PL()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_PL()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_PL()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		' Runs only after both lists are filled, so the selection events already see the new
@@ -34,15 +34,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_DE()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_DE()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_DE()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -51,15 +51,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_CH()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_CH()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_CH()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -68,15 +68,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_AT()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_AT()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_AT()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -85,15 +85,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_IT()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_IT()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_IT()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -106,28 +106,28 @@ Partial Public Class UserStandort
 	''' </summary>
 	Private Sub select_First_Item_Combo_SZ_WZ()
 		'Pre-Select für State Management (aktualisieren)
-		If Me.cmbo_SZ.Items.Count > 0 Then
+		If Me.comboSchneelastzone.Items.Count > 0 Then
 			' Setting SelectedIndex raises SelectedIndexChanged. Index 0 on an empty list would
 			' throw, hence the count check.
-			Me.cmbo_SZ.SelectedIndex = 0
+			Me.comboSchneelastzone.SelectedIndex = 0
 		End If
-		If Me.cmbo_WZ.Items.Count > 0 Then
-			Me.cmbo_WZ.SelectedIndex = 0
+		If Me.comboWindlastzone.Items.Count > 0 Then
+			Me.comboWindlastzone.SelectedIndex = 0
 		End If
 	End Sub
 
 
 	Private Sub init_SZ_WZ_TR()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_TR()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_TR()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -136,15 +136,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_FR()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_FR()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_FR()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()
@@ -153,15 +153,15 @@ Partial Public Class UserStandort
 
 	Private Sub init_SZ_WZ_UK()
 		'Schneelast setzen
-		cmbo_SZ.Items.Clear()
+		comboSchneelastzone.Items.Clear()
 		For Each sz As Schneelastzone In Schneelastzonen_UK()
-			cmbo_SZ.Items.Add(sz)
+			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
-		cmbo_WZ.Items.Clear()
+		comboWindlastzone.Items.Clear()
 		For Each wz As Windlastzone In Windlastzonen_UK()
-			cmbo_WZ.Items.Add(wz)
+			comboWindlastzone.Items.Add(wz)
 		Next
 
 		select_First_Item_Combo_SZ_WZ()

@@ -11,15 +11,15 @@ Partial Class UserStandort
         m_Euro = False
         ' Clearing first keeps each category from being listed twice when the user switches
         ' country and an init method runs again.
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
         ' Setting SelectedIndex to 0 on an empty list would throw, so the first entry is selected
         ' only when categories exist.
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""
@@ -42,14 +42,14 @@ Partial Class UserStandort
 
     Private Sub init_GK_GR()
         m_Euro = False
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
 
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""
@@ -69,14 +69,14 @@ Partial Class UserStandort
 #Region "GK_SK"
     Private Sub init_GK_SK()
         m_Euro = False
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
 
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""
@@ -96,14 +96,14 @@ Partial Class UserStandort
 #Region "GK_TR"
     Private Sub init_GK_TR()
         m_Euro = False
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
 
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""
@@ -124,14 +124,14 @@ Partial Class UserStandort
 #Region "GK_DE"
     Private Sub init_GK_DE()
         m_Euro = False
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
 
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""
@@ -153,14 +153,14 @@ Partial Class UserStandort
 
     Private Sub init_GK_GB()
         m_Euro = False
-        cmbGeländekategorie.Items.Clear()
+        comboGelaendekategorie.Items.Clear()
 
         For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
-            cmbGeländekategorie.Items.Add(kat)
+            comboGelaendekategorie.Items.Add(kat)
         Next
 
-        If cmbGeländekategorie.Items.Count > 0 Then
-            cmbGeländekategorie.SelectedIndex = 0
+        If comboGelaendekategorie.Items.Count > 0 Then
+            comboGelaendekategorie.SelectedIndex = 0
         End If
 
         lblWindzone.Text = ""

@@ -29,8 +29,8 @@ Partial Public Class UserStandort
                 pnl_Gelaendekategorie_4.Visible = False
                 ' When the list itself reported the change, its selection already shows the user's
                 ' choice and is left alone. Only other senders move it.
-                If p_sender IsNot cmb_Gelaendekategorie Then
-                    cmb_Gelaendekategorie.SelectedIndex = 1
+                If p_sender IsNot comboGelaendekategorie Then
+                    comboGelaendekategorie.SelectedIndex = 1
                 End If
 
             Case Gelaendekategorie.GELAENDEKATEGORIE_DE_1, Gelaendekategorie.GELAENDEKATEGORIE_FR_1, Gelaendekategorie.GELAENDEKATEGORIE_ES_1,
@@ -46,13 +46,13 @@ Partial Public Class UserStandort
                 ' The list index depends on the entries in the list. For GB, Items(0) is the
                 ' unknown placeholder and GB_0 is at index 1. Other lists put the level-0 entry at
                 ' index 1 and level 1 at index 2.
-                If Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 1
+                If Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 1
                     End If
                 Else
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 2
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 2
                     End If
                 End If
 
@@ -69,21 +69,21 @@ Partial Public Class UserStandort
                 pnl_Gelaendekategorie_4.Visible = False
                 ' Lists that start with the IT, GB or DE placeholder put level 2 at index 2. Any
                 ' other list puts it at index 3.
-                If Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 2
+                If Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 2
                     End If
-                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 2
+                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 2
                     End If
-                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 2
+                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 2
                     End If
                 Else
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 3
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 3
                     End If
                 End If
 
@@ -100,21 +100,21 @@ Partial Public Class UserStandort
                 pnl_Gelaendekategorie_4.Visible = False
                 ' Same order as level 2, one index higher: 3 for the GB, IT and DE placeholders,
                 ' otherwise 4.
-                If Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 3
+                If Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 3
                     End If
-                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 3
+                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 3
                     End If
-                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 3
+                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 3
                     End If
                 Else
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 4
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 4
                     End If
                 End If
 
@@ -130,17 +130,17 @@ Partial Public Class UserStandort
                 pnl_Gelaendekategorie_4.Visible = True
                 ' Lists that start with the IT or DE placeholder put level 4 at index 4. Other
                 ' lists put it at index 5.
-                If Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 4
+                If Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 4
                     End If
-                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(cmb_Gelaendekategorie.Items(0)) Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 4
+                ElseIf Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT.Equals(comboGelaendekategorie.Items(0)) Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 4
                     End If
-                ElseIf cmb_Gelaendekategorie.Items.Count > 5 Then
-                    If p_sender IsNot cmb_Gelaendekategorie Then
-                        cmb_Gelaendekategorie.SelectedIndex = 5
+                ElseIf comboGelaendekategorie.Items.Count > 5 Then
+                    If p_sender IsNot comboGelaendekategorie Then
+                        comboGelaendekategorie.SelectedIndex = 5
                     End If
                 End If
 
@@ -152,15 +152,15 @@ Partial Public Class UserStandort
                 pnl_Gelaendekategorie_2.Visible = False
                 pnl_Gelaendekategorie_3.Visible = False
                 pnl_Gelaendekategorie_4.Visible = False
-                If p_sender IsNot cmb_Gelaendekategorie Then
-                    cmb_Gelaendekategorie.SelectedIndex = 0
+                If p_sender IsNot comboGelaendekategorie Then
+                    comboGelaendekategorie.SelectedIndex = 0
                 End If
         End Select
 
         ' Listeners get the list's selected item, not p_GelaendeKategorie, so they see what the
         ' list shows after the sync. If nothing is selected, CType turns Nothing into the enum's
         ' default value. The delegate lets listeners call schreibeZonenWerte.
-        RaiseEvent GelaendeKategorieChanged(p_sender, CType(cmb_Gelaendekategorie.SelectedItem, Galnelio.Standort.Typ.Gelaendekategorie), New UserStandort.delegateSchreibeWerte(AddressOf schreibeZonenWerte))
+        RaiseEvent GelaendeKategorieChanged(p_sender, CType(comboGelaendekategorie.SelectedItem, Galnelio.Standort.Typ.Gelaendekategorie), New UserStandort.delegateSchreibeWerte(AddressOf schreibeZonenWerte))
 #End Region 'Aktionen ausführen
     End Sub
 

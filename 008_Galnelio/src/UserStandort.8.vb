@@ -39,84 +39,84 @@ Partial Class UserStandort
                 ' matches no case and stores nothing.
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_4)
                     ' Index -1 means no entry is selected and 0 is the leading unknown entry. Both
                     ' store the unknown value, so clearing the selection resets the category
                     ' instead of keeping the old one.
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT)
                 End Select
 
             ' The British list has only three categories, 0 to 2, at indices 1 to 3. Index 4 or 5
@@ -125,173 +125,173 @@ Partial Class UserStandort
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_2)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT)
                 End Select
 
             Case Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT
                 Select Case comboGelaendekategorie.SelectedIndex
                     Case 1
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_0)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_0)
                     Case 2
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_1)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_1)
                     Case 3
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_2)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_2)
                     Case 4
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_3)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_3)
                     Case 5
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_4)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_4)
                     Case -1, 0
-                        SetGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT)
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT)
                 End Select
         End Select
 

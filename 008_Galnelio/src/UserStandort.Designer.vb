@@ -4,6 +4,9 @@ Partial Class UserStandort
     Friend WithEvents pSchneelastzonenkarteGR As Galnelio.Controls.PanelWithPictureBoxLanguage
     Friend WithEvents pWindlastzonenkarteGR As Galnelio.Controls.PanelWithPictureBoxLanguage
     Friend WithEvents labSchneelastzoneTitel As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboSchneelastzone As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
+    Friend WithEvents comboWindlastzone As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
+    Friend WithEvents comboGelaendekategorie As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
     Friend WithEvents comboSchneelastzoneSmall As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
     Friend WithEvents labAuswahlSLZSmall As Galnelio.Controls.LabelLanguage
     Friend WithEvents comboWindlastzoneSmall As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
