@@ -1,0 +1,26 @@
+Namespace Galnelio.ERP
+
+    ''' <summary>
+    ''' Artikelgruppe eines Stücklistenartikels in den Daten für das ERP (Stammdaten.getArtikelgruppe).
+    ''' </summary>
+    Public Enum Artikelgruppe
+        ARTIKELGRUPPE_ALLGEMEIN
+        ARTIKELGRUPPE_PVMODUL
+        ARTIKELGRUPPE_WECHSELRICHTER
+        ARTIKELGRUPPE_AKKU
+        ARTIKELGRUPPE_FREISCHALTER
+        ARTIKELGRUPPE_KABEL
+        ARTIKELGRUPPE_MODULVERTEILER
+        ARTIKELGRUPPE_SICHERUNG
+        ARTIKELGRUPPE_VERBINDUNG
+        ARTIKELGRUPPE_HAKEN
+        ARTIKELGRUPPE_SCHIENE
+        ARTIKELGRUPPE_KLEMMEN
+        ARTIKELGRUPPE_SCHRAUBE
+        ARTIKELGRUPPE_BUEGEL
+        ARTIKELGRUPPE_STUETZEN
+        ARTIKELGRUPPE_UNTERKONSTRUKTRION
+        ARTIKELGRUPPE_VERBLECHUNG
+    End Enum
+
+End Namespace
