@@ -499,7 +499,7 @@ Namespace Galnelio.ERP
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' The path comes from the dialog, so the name from Global_Datenbankdatei is only a
                 ' default the user can change.
-                g_SerializerDatenbanken.startSerialize(Of Data)(dlg.FileName, tmp_Data, enumSerialisationType.XML)
+                g_SerializerDatenbanken.startSerialize(Of Data)(dlg.FileName, tmp_Data, Galnelio.Helper.XML.enumSerialisationType.XML)
             End If
         End Sub
 

@@ -183,7 +183,7 @@ Module Stammdaten
   ''' </summary>
   Public Sub writeStammdaten(ByVal p_FileName, ByVal tmp_ArtikelListe)
 
-    g_SerializerDatenbanken.startSerialize(Of ArtikelListe)(p_FileName, tmp_ArtikelListe, enumSerialisationType.JSON)
+    g_SerializerDatenbanken.startSerialize(Of ArtikelListe)(p_FileName, tmp_ArtikelListe, Galnelio.Helper.XML.enumSerialisationType.JSON)
 
   End Sub
 

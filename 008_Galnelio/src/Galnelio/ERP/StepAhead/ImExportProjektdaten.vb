@@ -26,7 +26,7 @@ Module ImExportProjektdaten
         End If
 
         Dim StepAheadProjekt As New StepAhead_Projekt
-        g_SerializerDatenbanken.startDeSerialize(Of StepAhead_Projekt)(p_filenameWithoutExtension, StepAheadProjekt, enumSerialisationType.XML, ".xml")
+        g_SerializerDatenbanken.startDeSerialize(Of StepAhead_Projekt)(p_filenameWithoutExtension, StepAheadProjekt, Galnelio.Helper.XML.enumSerialisationType.XML, ".xml")
 
         Return StepAheadProjekt
     End Function
@@ -280,7 +280,7 @@ Module ImExportProjektdaten
         StepAheadProjekt.ArtikelListe = ArtikelListe
         '_______________________________________________________________
 
-        g_SerializerDatenbanken.startSerialize(Of StepAhead_Projekt)(p_Folder, StepAheadProjekt, enumSerialisationType.XML)
+        g_SerializerDatenbanken.startSerialize(Of StepAhead_Projekt)(p_Folder, StepAheadProjekt, Galnelio.Helper.XML.enumSerialisationType.XML)
 
 
     End Sub

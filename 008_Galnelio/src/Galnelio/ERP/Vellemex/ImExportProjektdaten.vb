@@ -13,7 +13,7 @@ Namespace Galnelio.ERP.Vellemex
             p_filenameWithoutExtension = CStr(p_filenameWithoutExtension).Replace(".solfx", "")
 
             Dim projekt As New Vellemex_Projekt
-            g_SerializerDatenbanken.startDeSerialize(Of Vellemex_Projekt)(p_filenameWithoutExtension, projekt, enumSerialisationType.Xml, ".solfx")
+            g_SerializerDatenbanken.startDeSerialize(Of Vellemex_Projekt)(p_filenameWithoutExtension, projekt, Galnelio.Helper.XML.enumSerialisationType.Xml, ".solfx")
             Return projekt
         End Function
 
@@ -237,7 +237,7 @@ Namespace Galnelio.ERP.Vellemex
 
             ' This is written as XML. readProjektdatenVellemex reads the same type back with the
             ' ".solfx" extension.
-            g_SerializerDatenbanken.startSerialize(Of Vellemex_Projekt)(p_Folder, Vellemex_projektdaten, enumSerialisationType.Xml)
+            g_SerializerDatenbanken.startSerialize(Of Vellemex_Projekt)(p_Folder, Vellemex_projektdaten, Galnelio.Helper.XML.enumSerialisationType.Xml)
         End Sub
 
 
