@@ -18,7 +18,6 @@ Partial Public Module ModPVscout
 
 
 #Region " Variablen "
-   Private navigationsItemListe As Hashtable
 
 
 #End Region ' Variablen

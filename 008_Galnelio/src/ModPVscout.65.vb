@@ -78,7 +78,7 @@ Partial Module ModPVscout
         userFrameMenuFrame.abstandUnten = 10
         ' The text is looked up at call time, so it uses whatever language is active when these
         ' settings are built.
-        userFrameMenuFrame.titel = Sprache.doAText(1755)
+        userFrameMenuFrame.titel = Sprache.getText(1755)
         userFrameMenuFrame.schliessbar = False
         userFrameMenuFrame.verschiebbar = False
         userFrameMenuFrame.groessenAenderbar = False
@@ -86,7 +86,7 @@ Partial Module ModPVscout
         Dim returnValue As New FirmenEinstellungen("", "LANDANEX Plan", True, bannerEinstellung,
                                                    statusLeistenEinstellung, navigationsEinstellung,
                                                    menueLeistenEinstellung, userFrame, userFrameMenuFrame,
-                                                   FirmenEinstellungen.FarbEinstellung.getStandardFarbEinstellung())
+                                                   FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen())
 
         ' The order of these Add calls is the order of the entries in menuePunkte, so steps must
         ' be inserted at their place in the sequence.

@@ -1,0 +1,86 @@
+' Module members that only the modrest parts of ModPVscout ask for: the licence and feature checks and
+' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing.
+Partial Public Module ModPVscout
+
+    ''' <summary>
+    ''' The restricted version (the mounting-system version) leaves out design, wiring, storage,
+    ''' pricing and economics.
+    ''' </summary>
+    Private Function istEingeschraenkteVersion() As Boolean
+        Return ModMelvaToLizenz.isGestellversionVersion()
+    End Function
+
+    ''' <summary>
+    ''' The parts-list-only version is the mounting-system version.
+    ''' </summary>
+    Private Function istNurStuecklistenVersion() As Boolean
+        Return ModMelvaToLizenz.isGestellversionVersion()
+    End Function
+
+    ''' <summary>
+    ''' Without the mounting-system calculation there is no parts list.
+    ''' </summary>
+    Private Function istOhneStueckliste() As Boolean
+        Return Not ModStyleVerwaltung.GestellsystemberechnungAktiv()
+    End Function
+
+    Private Function istVerbrauchFreigeschaltet() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
+    Private Function istVerbrauchAktiviert() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
+    Private Function istSpeicherAktiviert() As Boolean
+        Return ModStyleVerwaltung.AkkuAktiv()
+    End Function
+
+    Private Function istPreiskalkulationAktiviert() As Boolean
+        Return ModStyleVerwaltung.PreiskalkulationAktiv()
+    End Function
+
+    ''' <summary>
+    ''' Tools and the quick design are shown to the customer only where the quick design is active.
+    ''' </summary>
+    Private Function checkKundenanzeige() As Boolean
+        Return ModStyleVerwaltung.SchnellauslegungAktiv()
+    End Function
+
+    Private Function getBannerLink() As String
+        Return ""
+    End Function
+
+    Private Function getStatusLeisteText() As String
+        Return ModMelvaToLizenz.getVersionstyp()
+    End Function
+
+    Private Function getStatusLeisteFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().backColor
+    End Function
+
+    Private Function getMenueHintergrundFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().backColor
+    End Function
+
+    Private Function getMenueTextFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().defaultForeColor
+    End Function
+
+    Private Function getMenueAuswahlFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().highlightBackColor
+    End Function
+
+    ''' <summary>
+    ''' The names of the entries (files and folders) of a folder; Nothing when the folder is missing.
+    ''' </summary>
+    Private Function getVerzeichnisStruktur(ByVal p_Pfad As String) As String()
+        If Not System.IO.Directory.Exists(p_Pfad) Then Return Nothing
+        Return System.IO.Directory.GetFileSystemEntries(p_Pfad).Select(Function(e) System.IO.Path.GetFileName(e)).ToArray()
+    End Function
+
+    Private Function istLeererEintrag(ByVal p_Eintrag As String) As Boolean
+        Return String.IsNullOrWhiteSpace(p_Eintrag)
+    End Function
+
+End Module

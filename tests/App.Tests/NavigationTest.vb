@@ -1,0 +1,39 @@
+Imports System.Collections
+Imports System.Linq
+Imports System.Reflection
+Imports Xunit
+
+Public Class NavigationTest
+
+    ''' <summary>
+    ''' Die Navigationsschritte (ModPVscout.buildNavigation): jeder Schritt, der unter einem anderen
+    ''' steht, nennt als Gruppe den Bildschirm eines Hauptschritts, und die Dialoge unter "Dachmaße"
+    ''' nennen die Beschriftung des Dach-Schritts, sonst verwirft das Hauptfenster sie.
+    ''' </summary>
+    <Fact>
+    Public Sub Schritte_nennen_vorhandene_Gruppen()
+        Dim modul As Type = GetType(ModPVscout)
+        Dim feld As FieldInfo = modul.GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static)
+        If feld.GetValue(Nothing) Is Nothing Then
+            modul.GetMethod("buildNavigation", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        End If
+        Dim liste As Hashtable = DirectCast(feld.GetValue(Nothing), Hashtable)
+
+        ' every MenuePunkt from Project (0) to Schnellauslegung (38) but the manual rewiring, which the
+        ' design screen opens itself (the main window skips the empty entry): 39 - 1
+        Assert.Equal(38, liste.Count)
+        Assert.False(liste.ContainsKey(ModPVscout.MenuePunkt.UserManuelleNachverschaltung))
+        Dim eintraege = liste.Values.Cast(Of FirmenEinstellungen.NavigationsItem)().ToList()
+        Dim hauptBildschirme = eintraege.Where(Function(e) e.groupName = "").Select(Function(e) e.ctrlName).ToList()
+        For Each e In eintraege.Where(Function(x) x.groupName <> "")
+            Assert.Contains(e.groupName, hauptBildschirme)
+        Next
+
+        Dim dach = DirectCast(liste(ModPVscout.MenuePunkt.Roof), FirmenEinstellungen.NavigationsItem)
+        Dim modulAuswahl = DirectCast(liste(ModPVscout.MenuePunkt.ModulAuswahl), FirmenEinstellungen.NavigationsItem)
+        Assert.Equal("FrmDach", dach.ctrlName)
+        Assert.True(modulAuswahl.isDialog)
+        Assert.Equal(dach.ctrlTextKey, modulAuswahl.parentNameSecondLevelCtrl)
+    End Sub
+
+End Class
