@@ -6,7 +6,7 @@ Module ModDatenbankVelterex
 
     'Globale Listen
     Private Database_HakenVelterex As List(Of Galnelio.Artikel.Haken)
-    Private Database_SchienenVelterex As List(Of Galnelio.Artikel.Schiene)
+    Private Database_SchienenVelterex As List(Of PVscout.Artikel.Schiene)
     Private Database_ModulklemmenVelterex As List(Of Galnelio.Artikel.Artikel)
     Private Database_SonstigesVelterex As List(Of Galnelio.Artikel.Artikel)
 
@@ -268,9 +268,9 @@ Module ModDatenbankVelterex
         Return False
     End Function
 
-    Public Function getDatabaseSchienenVelterex() As List(Of Galnelio.Artikel.Schiene)
+    Public Function getDatabaseSchienenVelterex() As List(Of PVscout.Artikel.Schiene)
         If Database_SchienenVelterex Is Nothing OrElse Database_SchienenVelterex.Count = 0 Then
-            Database_SchienenVelterex = New List(Of Galnelio.Artikel.Schiene)
+            Database_SchienenVelterex = New List(Of PVscout.Artikel.Schiene)
 
             SetzeLive_HerstellerID(Database_SchienenVelterex)
 
@@ -286,8 +286,8 @@ Module ModDatenbankVelterex
         Return Database_SchienenVelterex
     End Function
 
-    Public Function getDatabaseSchienenVelterex(p_ArtNum) As Galnelio.Artikel.Schiene
-        Dim returnArtikel As Galnelio.Artikel.Schiene = Nothing
+    Public Function getDatabaseSchienenVelterex(p_ArtNum) As PVscout.Artikel.Schiene
+        Dim returnArtikel As PVscout.Artikel.Schiene = Nothing
 
         For Each Artikel In ModDatenbankVelterex.getDatabaseSchienenVelterex()
             If Artikel.Artikelnummer.Equals(p_ArtNum) Then
@@ -300,10 +300,10 @@ Module ModDatenbankVelterex
     End Function
 
     'wie es aussieht unmöglich, dass ein Schienenanbieter keine Standardschiene anbietet
-    Private Function getFehlendeSchienenFuerManuelleStueckliste(p_ArtikelVorlage, p_OrginalArtNr) As Galnelio.Artikel.Schiene
+    Private Function getFehlendeSchienenFuerManuelleStueckliste(p_ArtikelVorlage, p_OrginalArtNr) As PVscout.Artikel.Schiene
         ' The template is late bound, so it must provide Verpackungseinheit, Einheit and
         ' Beschreibung1 with all five language texts, or the call fails at run time.
-        Dim Schiene = New Galnelio.Artikel.Schiene
+        Dim Schiene = New PVscout.Artikel.Schiene
 
         Schiene.Verpackungseinheit = p_ArtikelVorlage.Verpackungseinheit
 

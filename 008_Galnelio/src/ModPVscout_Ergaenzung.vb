@@ -1,5 +1,6 @@
 ' Module members that only the modrest parts of ModPVscout ask for: the licence and feature checks and
-' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing.
+' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing,
+' the live maker IDs of the article catalogues (ModDatenbank*).
 Partial Public Module ModPVscout
 
     ''' <summary>
@@ -82,5 +83,23 @@ Partial Public Module ModPVscout
     Private Function istLeererEintrag(ByVal p_Eintrag As String) As Boolean
         Return String.IsNullOrWhiteSpace(p_Eintrag)
     End Function
+
+    ''' <summary>
+    ''' Gives each article of a catalogue the maker ID that the live maker list
+    ''' (getLive_HerstellerIdDatabase) holds for its maker's name. Without that list, or for a maker
+    ''' it does not name, the article keeps its own.
+    ''' </summary>
+    Public Sub SetzeLive_HerstellerID(Of TypeWithHersteller As Galnelio.Artikel.Artikel)(ByRef p_DbArtikel As List(Of TypeWithHersteller))
+        Dim liveHersteller As List(Of Galnelio.Live_HerstellerID) = getLive_HerstellerIdDatabase()
+        If liveHersteller Is Nothing OrElse p_DbArtikel Is Nothing Then Return
+
+        For Each einArtikel As Galnelio.Artikel.Artikel In p_DbArtikel
+            Dim hersteller As String = einArtikel.Hersteller
+            Dim eintrag As Galnelio.Live_HerstellerID = liveHersteller.Find(Function(l) l IsNot Nothing AndAlso String.Equals(l.HerstellerName, hersteller, StringComparison.OrdinalIgnoreCase))
+            If eintrag IsNot Nothing Then
+                einArtikel.HerstellerID = eintrag.HerstellerID
+            End If
+        Next
+    End Sub
 
 End Module

@@ -374,7 +374,7 @@ Partial Public Module ModPVscout
       If PVscout.Gestellsystem.GestellsystemManager.getMoeglicheHersteller.Contains(PVscout.Gestellsystem.Hersteller.Velterex) Then
         ' Velterex's rail database is read directly, and each element is cast to Schiene by the
         ' loop variable, so its entries must be Schiene instances.
-        For Each schiene As Galnelio.Artikel.Schiene In ModDatenbankVelterex.getDatabaseSchienenVelterex()
+        For Each schiene As PVscout.Artikel.Schiene In ModDatenbankVelterex.getDatabaseSchienenVelterex()
           If schiene.Aktiv Then
             Liste.Add(schiene)
           End If
