@@ -25,10 +25,10 @@ Partial Module ModPVscout
     ''' list, never Nothing. With p_beachteVerfuegbarkeit False most sources keep unavailable
     ''' articles, but several maker sources always drop them, as noted at each.
     ''' </summary>
-    Public Function g_dlgMain_HoleArtiekelmitArtikelgruppe(ByVal p_ArtikelGruppe As ArtikelGruppe, ByVal p_beachteVerfuegbarkeit As Boolean) As List(Of Artikel)
+    Public Function g_dlgMain_HoleArtiekelmitArtikelgruppe(ByVal p_ArtikelGruppe As ArtikelGruppe, ByVal p_beachteVerfuegbarkeit As Boolean) As List(Of Galnelio.Artikel.Artikel)
         ' Results are appended in block order: own catalogue first, then makers in the order
         ' below. Callers see that order.
-        Dim ListeArtikel As New List(Of Artikel)
+        Dim ListeArtikel As New List(Of Galnelio.Artikel.Artikel)
 
         ' PVSCOUT
 
@@ -37,7 +37,7 @@ Partial Module ModPVscout
             ' are appended at the end. The getter is called once for the Nothing check and again
             ' here, so the check only protects ConvertAll if both calls return the same list.
             ' Inside the loop the variable Artikel shadows the type name Artikel.
-            For Each Artikel In getStuetzenDatabase.ConvertAll(Of Artikel)(AddressOf ConvertStuetzeToArtikel)
+            For Each Artikel In getStuetzenDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertStuetzeToArtikel)
                 ' An article is skipped only when it is unavailable and the caller asked to
                 ' respect availability. Every other case falls into the else branch.
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
@@ -54,7 +54,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.SCHRAUBE) AndAlso ModDatenbankCalnovia.getDatabaseSchraubenCalnovia() IsNot Nothing Then
             ' ConvertAll builds a new list through the converter, so the converter runs once per
             ' database entry on every call.
-            For Each Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchraubeToMelvaToArtikel)
+            For Each Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchraubeToMelvaToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -67,7 +67,7 @@ Partial Module ModPVscout
         ' call. Each needs a matching group and a non-Nothing database, then applies the same
         ' availability rule.
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.FREISCHALTER) AndAlso getFreischalterDatabase() IsNot Nothing Then
-            For Each Artikel In getFreischalterDatabase.ConvertAll(Of Artikel)(AddressOf ConvertFreischalterToArtikel)
+            For Each Artikel In getFreischalterDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertFreischalterToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -77,7 +77,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.KABEL) AndAlso getKabelStreckenDatabase() IsNot Nothing Then
-            For Each Artikel In getKabelStreckenDatabase.ConvertAll(Of Artikel)(AddressOf ConvertKabelStreckeToArtikel)
+            For Each Artikel In getKabelStreckenDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertKabelStreckeToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -87,7 +87,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.MONITORING_PVSCOUT) AndAlso getMonitoringDatabasePVscout() IsNot Nothing Then
-            For Each Artikel In getMonitoringDatabasePVscout.ConvertAll(Of Artikel)(AddressOf ConvertMonitoringPVscoutToArtikel)
+            For Each Artikel In getMonitoringDatabasePVscout.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertMonitoringPVscoutToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -97,7 +97,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.MODULVERTEILER) AndAlso getModulverteilerDatabase() IsNot Nothing Then
-            For Each Artikel In getModulverteilerDatabase.ConvertAll(Of Artikel)(AddressOf ConvertModulverteilerToArtikel)
+            For Each Artikel In getModulverteilerDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertModulverteilerToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -107,7 +107,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.PVMODUL) AndAlso getPVModulDatabase() IsNot Nothing Then
-            For Each Artikel In getPVModulDatabase.ConvertAll(Of Artikel)(AddressOf ConvertPVModulToArtikel)
+            For Each Artikel In getPVModulDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertPVModulToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -119,7 +119,7 @@ Partial Module ModPVscout
         ' Inverter packages come from getWechselrichterpakete rather than a ...Database getter,
         ' but are filtered the same way.
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.WRPAKET) AndAlso getWechselrichterpakete() IsNot Nothing Then
-            For Each Artikel In getWechselrichterpakete.ConvertAll(Of Artikel)(AddressOf ConvertWechselrichterpaketToArtikel)
+            For Each Artikel In getWechselrichterpakete.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertWechselrichterpaketToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -130,7 +130,7 @@ Partial Module ModPVscout
 
         ' VERBINDUNG is served from getYSteckerDatabase through ConvertVerbindungToArtikel.
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.VERBINDUNG) AndAlso getYSteckerDatabase() IsNot Nothing Then
-            For Each Artikel In getYSteckerDatabase.ConvertAll(Of Artikel)(AddressOf ConvertVerbindungToArtikel)
+            For Each Artikel In getYSteckerDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertVerbindungToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -140,7 +140,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.WECHSELRICHTER) AndAlso getWechselrichterDatabase() IsNot Nothing Then
-            For Each Artikel In getWechselrichterDatabase.ConvertAll(Of Artikel)(AddressOf ConvertWechselrichterToArtikel)
+            For Each Artikel In getWechselrichterDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertWechselrichterToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -150,7 +150,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.DCOPTIMIZER) AndAlso getDCOptimizerDatabase() IsNot Nothing Then
-            For Each Artikel In getDCOptimizerDatabase.ConvertAll(Of Artikel)(AddressOf ConvertDCOptimizerToArtikel)
+            For Each Artikel In getDCOptimizerDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertDCOptimizerToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -160,7 +160,7 @@ Partial Module ModPVscout
         End If
 
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.AKKU) AndAlso getAkkuDatabase() IsNot Nothing Then
-            For Each Artikel In getAkkuDatabase.ConvertAll(Of Artikel)(AddressOf ConvertAkkuToArtikel)
+            For Each Artikel In getAkkuDatabase.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ConvertAkkuToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
@@ -176,7 +176,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.HACKEN) Then
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.rallatix) AndAlso ModDatenbankRALLATIX.getDatabaseHakenRALLATIX IsNot Nothing Then
-                For Each Artikel In ModDatenbankRALLATIX.getDatabaseHakenRALLATIX.ConvertAll(Of Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXHackenToMelvaToArtikel)
+                For Each Artikel In ModDatenbankRALLATIX.getDatabaseHakenRALLATIX.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -189,7 +189,7 @@ Partial Module ModPVscout
             ' left out. GetDatabaseHaken must not return Nothing here, or ConvertAll throws a
             ' NullReferenceException.
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Renvotro) Then
-                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseHaken.ConvertAll(Of Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertHackenToMelvaToArtikel)
+                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseHaken.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar Then
                         'nichts tun
                     Else
@@ -199,7 +199,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Calnovia) AndAlso ModDatenbankCalnovia.getDatabaseHakenCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseHakenCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaHackenToMelvaToArtikel)
+                For Each Artikel In ModDatenbankCalnovia.getDatabaseHakenCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -225,7 +225,7 @@ Partial Module ModPVscout
                 ' The loop variable is typed Haken, so each converted article is cast on every
                 ' iteration. A converter result that is not a Haken throws InvalidCastException.
                 ' The same applies to the hook blocks that follow.
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankLANNELIA.getDatabaseHakenLANNELIA.ConvertAll(Of Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankLANNELIA.getDatabaseHakenLANNELIA.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -235,7 +235,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Lanvotra) AndAlso ModDatenbankLanvotra.getDatabaseHakenLanvotra IsNot Nothing Then
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankLanvotra.getDatabaseHakenLanvotra.ConvertAll(Of Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankLanvotra.getDatabaseHakenLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -245,7 +245,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.MiveTro) AndAlso ModDatenbankMiveTro.getDatabaseHakenMiveTro IsNot Nothing Then
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankMiveTro.getDatabaseHakenMiveTro.ConvertAll(Of Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankMiveTro.getDatabaseHakenMiveTro.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -256,7 +256,7 @@ Partial Module ModPVscout
 
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankWelvinex.getDatabaseHakenWelvinex IsNot Nothing Then
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankWelvinex.getDatabaseHakenWelvinex.ConvertAll(Of Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankWelvinex.getDatabaseHakenWelvinex.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexHackenToMelvaToArtikel)
                     ' welvinex hooks always drop unavailable articles, regardless of
                     ' p_beachteVerfuegbarkeit.
                     If Not Artikel.ArtikelIstVerfuegbar Then
@@ -268,7 +268,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.IXRATEC) AndAlso ModDatenbankIXRATEC.getDatabaseHakenIXRATEC IsNot Nothing Then
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankIXRATEC.getDatabaseHakenIXRATEC.ConvertAll(Of Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankIXRATEC.getDatabaseHakenIXRATEC.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECHackenToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -278,7 +278,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Zenlalio) AndAlso ModDatenbankZenlalio.getDatabaseHakenZenlalio IsNot Nothing Then
-                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankZenlalio.getDatabaseHakenZenlalio.ConvertAll(Of Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioHackenToMelvaToArtikel)
+                For Each Artikel As Galnelio.Artikel.Haken In ModDatenbankZenlalio.getDatabaseHakenZenlalio.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioHackenToMelvaToArtikel)
                     ' Zenlalio hooks likewise always drop unavailable articles, regardless of
                     ' p_beachteVerfuegbarkeit.
                     If Not Artikel.ArtikelIstVerfuegbar Then
@@ -295,7 +295,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.KLEMMEN) Then
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.rallatix) AndAlso ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX IsNot Nothing Then
-                For Each Artikel In ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX.ConvertAll(Of Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -305,7 +305,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Calnovia) AndAlso ModDatenbankCalnovia.getDatabaseKlemmenCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseKlemmenCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankCalnovia.getDatabaseKlemmenCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -317,7 +317,7 @@ Partial Module ModPVscout
             ' Renvotro clamps always drop unavailable articles. GetDatabaseKlemmen must not return
             ' Nothing, or ConvertAll throws.
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Renvotro) Then
-                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseKlemmen.ConvertAll(Of Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertKlemmeToMelvaToArtikel)
+                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseKlemmen.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar Then
                         'nichts tun
                     Else
@@ -339,7 +339,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.LANNELIA) AndAlso ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA IsNot Nothing Then
-                For Each Artikel In ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA.ConvertAll(Of Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -349,7 +349,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Lanvotra) AndAlso ModDatenbankLanvotra.getDatabaseKlemmenLanvotra IsNot Nothing Then
-                For Each Artikel In ModDatenbankLanvotra.getDatabaseKlemmenLanvotra.ConvertAll(Of Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLanvotra.getDatabaseKlemmenLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -359,7 +359,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.MiveTro) AndAlso ModDatenbankMiveTro.getDatabaseKlemmenMiveTro IsNot Nothing Then
-                For Each Artikel In ModDatenbankMiveTro.getDatabaseKlemmenMiveTro.ConvertAll(Of Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankMiveTro.getDatabaseKlemmenMiveTro.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -369,7 +369,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.IXRATEC) AndAlso ModDatenbankIXRATEC.getDatabaseKlemmenIXRATEC IsNot Nothing Then
-                For Each Artikel In ModDatenbankIXRATEC.getDatabaseKlemmenIXRATEC.ConvertAll(Of Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankIXRATEC.getDatabaseKlemmenIXRATEC.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -380,7 +380,7 @@ Partial Module ModPVscout
 
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankWelvinex.getDatabaseKlemmenWelvinex IsNot Nothing Then
-                For Each Artikel In ModDatenbankWelvinex.getDatabaseKlemmenWelvinex.ConvertAll(Of Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankWelvinex.getDatabaseKlemmenWelvinex.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -390,7 +390,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Zenlalio) AndAlso ModDatenbankZenlalio.getDatabaseKlemmenZenlalio IsNot Nothing Then
-                For Each Artikel In ModDatenbankZenlalio.getDatabaseKlemmenZenlalio.ConvertAll(Of Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioKlemmeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankZenlalio.getDatabaseKlemmenZenlalio.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioKlemmeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -405,7 +405,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.SCHIENE) Then
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.rallatix) AndAlso ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX IsNot Nothing Then
-                For Each Artikel In ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX.ConvertAll(Of Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXSchieneToMelvaToArtikel)
                     ' p_beachteVerfuegbarkeit is not consulted, so unavailable RALLATIX rails are
                     ' left out even when the caller wants them.
                     If Not Artikel.ArtikelIstVerfuegbar Then
@@ -419,7 +419,7 @@ Partial Module ModPVscout
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Renvotro) Then
                 ' GetDatabaseSchiene must not return Nothing, or ConvertAll throws. Unavailable
                 ' Renvotro rails are always left out.
-                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseSchiene.ConvertAll(Of Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertSchieneToMelvaToArtikel)
+                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseSchiene.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertSchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar Then
                         'nichts tun
                     Else
@@ -429,7 +429,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Calnovia) AndAlso ModDatenbankCalnovia.getDatabaseSchieneCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseSchieneCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankCalnovia.getDatabaseSchieneCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchieneToMelvaToArtikel)
                     ' p_beachteVerfuegbarkeit is not consulted, so unavailable Calnovia rails are
                     ' left out even when the caller wants them.
                     If Not Artikel.ArtikelIstVerfuegbar Then
@@ -463,7 +463,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.LANNELIA) AndAlso ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA IsNot Nothing Then
-                For Each Artikel In ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA.ConvertAll(Of Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIASchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIASchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -473,7 +473,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Lanvotra) AndAlso ModDatenbankLanvotra.getDatabaseSchieneLanvotra IsNot Nothing Then
-                For Each Artikel In ModDatenbankLanvotra.getDatabaseSchieneLanvotra.ConvertAll(Of Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLanvotra.getDatabaseSchieneLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraSchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -483,7 +483,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.MiveTro) AndAlso ModDatenbankMiveTro.getDatabaseSchieneMiveTro IsNot Nothing Then
-                For Each Artikel In ModDatenbankMiveTro.getDatabaseSchieneMiveTro.ConvertAll(Of Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankMiveTro.getDatabaseSchieneMiveTro.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroSchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -493,7 +493,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankWelvinex.getDatabaseSchieneWelvinex IsNot Nothing Then
-                For Each Artikel In ModDatenbankWelvinex.getDatabaseSchieneWelvinex.ConvertAll(Of Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankWelvinex.getDatabaseSchieneWelvinex.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexSchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -503,7 +503,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Zenlalio) AndAlso ModDatenbankZenlalio.getDatabaseSchieneZenlalio IsNot Nothing Then
-                For Each Artikel In ModDatenbankZenlalio.getDatabaseSchieneZenlalio.ConvertAll(Of Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioSchieneToMelvaToArtikel)
+                For Each Artikel In ModDatenbankZenlalio.getDatabaseSchieneZenlalio.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioSchieneToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -518,7 +518,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.UNTERKONSTRUKTRION) Then
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.rallatix) AndAlso ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX IsNot Nothing Then
-                For Each Artikel In ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX.ConvertAll(Of Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -530,7 +530,7 @@ Partial Module ModPVscout
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Renvotro) Then
                 ' GetDatabaseUnterkonstruktion must not return Nothing, or ConvertAll throws.
                 ' Unavailable Renvotro articles are always left out.
-                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseUnterkonstruktion.ConvertAll(Of Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseUnterkonstruktion.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar Then
                         'nichts tun
                     Else
@@ -540,7 +540,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Calnovia) AndAlso ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -562,7 +562,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.LANNELIA) AndAlso ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA IsNot Nothing Then
-                For Each Artikel In ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA.ConvertAll(Of Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLANNELIA.ConvertLANNELIAUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -572,7 +572,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Lanvotra) AndAlso ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra IsNot Nothing Then
-                For Each Artikel In ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra.ConvertAll(Of Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -582,7 +582,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.IXRATEC) AndAlso ModDatenbankIXRATEC.getDatabaseUnterkonstruktionIXRATEC IsNot Nothing Then
-                For Each Artikel In ModDatenbankIXRATEC.getDatabaseUnterkonstruktionIXRATEC.ConvertAll(Of Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankIXRATEC.getDatabaseUnterkonstruktionIXRATEC.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -592,7 +592,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.MiveTro) AndAlso ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro IsNot Nothing Then
-                For Each Artikel In ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro.ConvertAll(Of Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankMiveTro.ConvertMiveTroUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -602,7 +602,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankWelvinex.getDatabaseUnterkonstruktionWelvinex IsNot Nothing Then
-                For Each Artikel In ModDatenbankWelvinex.getDatabaseUnterkonstruktionWelvinex.ConvertAll(Of Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankWelvinex.getDatabaseUnterkonstruktionWelvinex.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -612,7 +612,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Zenlalio) AndAlso ModDatenbankZenlalio.getDatabaseUnterkonstruktionZenlalio IsNot Nothing Then
-                For Each Artikel In ModDatenbankZenlalio.getDatabaseUnterkonstruktionZenlalio.ConvertAll(Of Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioUnterkonstruktionToMelvaToArtikel)
+                For Each Artikel In ModDatenbankZenlalio.getDatabaseUnterkonstruktionZenlalio.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioUnterkonstruktionToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -627,7 +627,7 @@ Partial Module ModPVscout
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.SCHRAUBE) Then
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankCalnovia.getDatabaseSchraubenCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia.ConvertAll(Of Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchraubeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -639,7 +639,7 @@ Partial Module ModPVscout
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Renvotro) Then
                 ' GetDatabaseSchrauben must not return Nothing, or ConvertAll throws. Unavailable
                 ' Renvotro screws are always left out, whatever p_beachteVerfuegbarkeit says.
-                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseSchrauben.ConvertAll(Of Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertSchraubeToMelvaToArtikel)
+                For Each Artikel In Renvotro.Datenbank.ModDatenbank.GetDatabaseSchrauben.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf Renvotro.Datenbank.ModDatenbank.ConvertSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar Then
                         'nichts tun
                     Else
@@ -649,7 +649,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankLanvotra.getDatabaseSchraubenLanvotra IsNot Nothing Then
-                For Each Artikel In ModDatenbankLanvotra.getDatabaseSchraubenLanvotra.ConvertAll(Of Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraSchraubeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankLanvotra.getDatabaseSchraubenLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -659,7 +659,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.IXRATEC) AndAlso ModDatenbankIXRATEC.getDatabaseSchraubenIXRATEC IsNot Nothing Then
-                For Each Artikel In ModDatenbankIXRATEC.getDatabaseSchraubenIXRATEC.ConvertAll(Of Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECSchraubeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankIXRATEC.getDatabaseSchraubenIXRATEC.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankIXRATEC.ConvertIXRATECSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -669,7 +669,7 @@ Partial Module ModPVscout
             End If
 
             If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Zenlalio) AndAlso ModDatenbankZenlalio.getDatabaseSchraubenZenlalio IsNot Nothing Then
-                For Each Artikel In ModDatenbankZenlalio.getDatabaseSchraubenZenlalio.ConvertAll(Of Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioSchraubeToMelvaToArtikel)
+                For Each Artikel In ModDatenbankZenlalio.getDatabaseSchraubenZenlalio.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankZenlalio.ConvertZenlalioSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -684,7 +684,7 @@ Partial Module ModPVscout
         ' test checks the maker first, then the group, so getMoeglicheHersteller is queried on
         ' every call whatever group is requested.
         If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.rallatix) AndAlso ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.STUETZEN) AndAlso ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX IsNot Nothing Then
-            For Each Artikel In ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX.ConvertAll(Of Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXStuetzenToMelvaToArtikel)
+            For Each Artikel In ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankRALLATIX.ConvertRALLATIXStuetzenToMelvaToArtikel)
                 If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                     'nichts tun
                 Else
