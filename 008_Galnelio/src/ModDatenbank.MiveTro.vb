@@ -276,7 +276,7 @@ Module ModDatenbankMiveTro
 
         ' The built list always has exactly one rail type, "Typ 1", for both module carrier and
         ' base profiles.
-        schienentyp = New MiveTro.Typ.Schienentyp(Nothing, New List(Of MiveTro.Typ.Profilart)(New MiveTro.Typ.Profilart() {MiveTro.Typ.Profilart.Modultraegerprofil, MiveTro.Typ.Profilart.Basisprofil}),
+        schienentyp = New MiveTro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}),
                                              New Galnelio.Datentypen.ArtikelText("Typ 1"), False, "Typ 1", "Typ 1")
         result.Add(schienentyp)
 

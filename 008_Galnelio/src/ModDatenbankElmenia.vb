@@ -338,15 +338,15 @@ Module ModDatenbankElmenia
         Dim _result As New List(Of elmenia.Typ.Schienentyp)
         Dim _tmp As elmenia.Typ.Schienentyp
 
-        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of elmenia.Typ.Profilart)(New elmenia.Typ.Profilart() {elmenia.Typ.Profilart.Modultraegerprofil, elmenia.Typ.Profilart.Basisprofil}),
+        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}),
                                    New ArtikelText("Q-Rail", "", "", "", "", ""), False, "Q-Rail", "Q-Rail")
         _result.Add(_tmp)
 
-        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of elmenia.Typ.Profilart)(New elmenia.Typ.Profilart() {elmenia.Typ.Profilart.Modultraegerprofil, elmenia.Typ.Profilart.Basisprofil}),
+        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}),
                                    New ArtikelText("Step 60", "", "", "", "", ""), False, "Step 60", "Step 60")
         _result.Add(_tmp)
 
-        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of elmenia.Typ.Profilart)(New elmenia.Typ.Profilart() {elmenia.Typ.Profilart.Modultraegerprofil, elmenia.Typ.Profilart.Basisprofil}),
+        _tmp = New elmenia.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}),
                                    New ArtikelText("Step 100", "", "", "", "", ""), False, "Step 100", "Step 100")
         _result.Add(_tmp)
 

@@ -314,28 +314,28 @@ Module ModDatenbankIXRATEC
         ' The first type counts as both a module carrier and a base profile. All other types here
         ' are module carriers only. Each name is passed as the text and also as the last two
         ' arguments.
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil, Profilart.Basisprofil}, New ArtikelText("L2000 LI"), False, "L2000 LI", "L2000 LI")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil, Profilart.Basisprofil}, New ArtikelText("L2000 LI"), False, "L2000 LI", "L2000 LI")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma UNI"), False, "Sigma UNI", "Sigma UNI")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma UNI"), False, "Sigma UNI", "Sigma UNI")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 2020 U"), False, "Flex MC 2020 U", "Flex MC 2020 U")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 2020 U"), False, "Flex MC 2020 U", "Flex MC 2020 U")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 3000"), False, "Flex MC 3000", "Flex MC 3000")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 3000"), False, "Flex MC 3000", "Flex MC 3000")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 4500"), False, "Flex MC 4500", "Flex MC 4500")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Flex MC 4500"), False, "Flex MC 4500", "Flex MC 4500")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma PS 2000"), False, "Sigma PS 2000", "Sigma PS 2000")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma PS 2000"), False, "Sigma PS 2000", "Sigma PS 2000")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma XS"), False, "Sigma XS", "Sigma XS")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma XS"), False, "Sigma XS", "Sigma XS")
         l_erg.Add(tmpSchienen)
 
-        tmpSchienen = New Schienentyp(Nothing, New List(Of IXRATEC.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma PS 3000"), False, "Sigma PS 3000", "Sigma PS 3000")
+        tmpSchienen = New Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart) From {Profilart.Modultraegerprofil}, New ArtikelText("Sigma PS 3000"), False, "Sigma PS 3000", "Sigma PS 3000")
         l_erg.Add(tmpSchienen)
 
 

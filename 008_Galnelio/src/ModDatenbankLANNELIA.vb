@@ -610,15 +610,15 @@ Module ModDatenbankLANNELIA
         Dim tmp_SchienenTyp As Typ.Schienentyp
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400341", "400341") 'Basisprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400341", "400341") 'Basisprofil 40
         _return.Add(tmp_SchienenTyp)
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400342", "400342") 'Modulträgerprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400342", "400342") 'Modulträgerprofil 40
         _return.Add(tmp_SchienenTyp)
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Basisprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400343", "400343") 'Basisprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Basisprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400343", "400343") 'Basisprofil 40
         _return.Add(tmp_SchienenTyp)
 
         Return _return

@@ -194,91 +194,91 @@ Module ModDatenbankRALLATIX
     Public Function erzeugeSchienenTypen() As List(Of RALLATIX.Typ.Schienentyp)
         Dim liste As New List(Of RALLATIX.Typ.Schienentyp)
         Dim schienentyp As RALLATIX.Typ.Schienentyp
-        Dim profile() As RALLATIX.Typ.Profilart
+        Dim profile() As Galnelio.Typ.Profilart
 
         ' This first type gets an empty Profilart list. The next 13 types get Basisprofil plus
         ' Modultraegerprofil, and the last six get Einlegeprofil only.
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_35, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_35, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
         'Profil definieren
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
         ' Each type receives its own List built from the array, so changing one type's profile
         ' list leaves the others untouched.
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_V2_35, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_V2_35, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_2xV1, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_2xV1, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_R4_10_36_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_R4_10_36_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_R4_10_36_18, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_R4_10_36_18, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_27_R4_12_55_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_27_R4_12_55_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_31_R4_15_50, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_31_R4_15_50, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_31_R4_15_50_Level12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_31_R4_15_50_Level12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_27MnCr5, My.Resources.CALLENEX_Material_27MnCr5)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_41_R4_15_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_41_R4_15_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_50_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_50_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R4_15_63_R4_18_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R4_15_63_R4_18_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_80_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_R6_15_80_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Basisprofil, RALLATIX.Typ.Profilart.Modultraegerprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_61_R8_25_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_61_R8_25_63_13, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
         ' From here on every type is Einlegeprofil only.
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_HW6_35_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_21_HW6_35_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_27_SW_6_46_8, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_27_SW_6_46_8, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_35_35uni_60_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_35_35uni_60_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_SW_8_78_8, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_51_SW_8_78_8, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_55_30uni_150_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_55_30uni_150_12, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
-        profile = {RALLATIX.Typ.Profilart.Einlegeprofil}
-        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of RALLATIX.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_61_DW_12_155_10, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
+        profile = {Galnelio.Typ.Profilart.Einlegeprofil}
+        schienentyp = New RALLATIX.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(profile), New Galnelio.Datentypen.ArtikelText(My.Resources.CALLENEX_Schienentyp_CALLENEX_61_DW_12_155_10, "", "", "", "", ""), False, My.Resources.CALLENEX_Material_ALU, My.Resources.CALLENEX_Material_ALU)
         liste.Add(schienentyp)
 
         Return liste

@@ -272,7 +272,7 @@ Module ModDatenbankWelvinex
       Dim output As New List(Of welvinex.Typ.Schienentyp)
 
       Dim _schiene As welvinex.Typ.Schienentyp
-      _schiene = New welvinex.Typ.Schienentyp(Nothing, New List(Of welvinex.Typ.Profilart)({welvinex.Typ.Profilart.Modultraegerprofil, welvinex.Typ.Profilart.Basisprofil}), New Galnelio.Datentypen.ArtikelText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364), "", "", "", ""), False, r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364))
+      _schiene = New welvinex.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}), New Galnelio.Datentypen.ArtikelText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364), "", "", "", ""), False, r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1364))
       output.Add(_schiene)
 
       Return output

@@ -395,16 +395,16 @@ Friend Module ModDatenbankZenlalio
 
         Dim lSchienenTyp As Zenlalio.Typ.Schienentyp
 
-        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Zenlalio.Typ.Profilart)({Zenlalio.Typ.Profilart.Modultraegerprofil, Zenlalio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4040", "", "", "", "", String.Empty), False, "WM-4040", "WM-4040")
+        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4040", "", "", "", "", String.Empty), False, "WM-4040", "WM-4040")
         ret.Add(lSchienenTyp)
 
-        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Zenlalio.Typ.Profilart)({Zenlalio.Typ.Profilart.Modultraegerprofil, Zenlalio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4040 EcoMont Easy", "", "", "", "", String.Empty), False, "WM-4040 EcoMont Easy", "WM-4040 EcoMont Easy")
+        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4040 EcoMont Easy", "", "", "", "", String.Empty), False, "WM-4040 EcoMont Easy", "WM-4040 EcoMont Easy")
         ret.Add(lSchienenTyp)
 
-        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Zenlalio.Typ.Profilart)({Zenlalio.Typ.Profilart.Modultraegerprofil, Zenlalio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4045 Rail", "", "", "", "", String.Empty), False, "WM-4045 Rail", "WM-4045 Rail")
+        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil}), New ArtikelText("WM-4045 Rail", "", "", "", "", String.Empty), False, "WM-4045 Rail", "WM-4045 Rail")
         ret.Add(lSchienenTyp)
 
-        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Zenlalio.Typ.Profilart)({Zenlalio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("UNI", "", "", "", "", String.Empty), False, "UNI", "UNI")
+        lSchienenTyp = New Zenlalio.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("UNI", "", "", "", "", String.Empty), False, "UNI", "UNI")
         ret.Add(lSchienenTyp)
 
         Return ret

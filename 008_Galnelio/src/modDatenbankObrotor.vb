@@ -333,21 +333,21 @@ Module modDatenbankObrotor
         Dim SchienenTypenListe = New List(Of Obrotor.Typ.Schienentyp)
 
         Dim neuerTyp As Obrotor.Typ.Schienentyp
-        Dim proFilArten() As Obrotor.Typ.Profilart
+        Dim proFilArten() As Galnelio.Typ.Profilart
         ReDim proFilArten(1)
-        proFilArten(0) = Obrotor.Typ.Profilart.Modultraegerprofil
-        proFilArten(1) = Obrotor.Typ.Profilart.Basisprofil
+        proFilArten(0) = Galnelio.Typ.Profilart.Modultraegerprofil
+        proFilArten(1) = Galnelio.Typ.Profilart.Basisprofil
 
-        neuerTyp = New Obrotor.Typ.Schienentyp(Nothing, New List(Of Obrotor.Typ.Profilart)(proFilArten), New Galnelio.Datentypen.ArtikelText("MVT-S", "", "", "", "", String.Empty), False, "MVT-S", "MVT-S")
+        neuerTyp = New Obrotor.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(proFilArten), New Galnelio.Datentypen.ArtikelText("MVT-S", "", "", "", "", String.Empty), False, "MVT-S", "MVT-S")
         SchienenTypenListe.Add(neuerTyp)
 
         ' ReDim creates a new array. Each list takes its items from the array, so refilling it
         ' does not change the first type.
         ReDim proFilArten(1)
-        proFilArten(0) = Obrotor.Typ.Profilart.Modultraegerprofil
-        proFilArten(1) = Obrotor.Typ.Profilart.Basisprofil
+        proFilArten(0) = Galnelio.Typ.Profilart.Modultraegerprofil
+        proFilArten(1) = Galnelio.Typ.Profilart.Basisprofil
 
-        neuerTyp = New Obrotor.Typ.Schienentyp(Nothing, New List(Of Obrotor.Typ.Profilart)(proFilArten), New Galnelio.Datentypen.ArtikelText("MVT-S XL", "", "", "", "", String.Empty), False, "MVT-S XL", "MVT-S XL")
+        neuerTyp = New Obrotor.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(proFilArten), New Galnelio.Datentypen.ArtikelText("MVT-S XL", "", "", "", "", String.Empty), False, "MVT-S XL", "MVT-S XL")
         SchienenTypenListe.Add(neuerTyp)
 
 

@@ -65,7 +65,7 @@ Partial Public Class Schienentyp
         End Set
     End Property
 
-    Private m_Arten As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
 
     Private m_Name As Galnelio.Interface.Artikel.IArtikelText
 
@@ -74,11 +74,11 @@ Partial Public Class Schienentyp
     ' ReSharper disable once InconsistentNaming
     Private m_NameResourceStreamIcon As String
 
-    Public Property Arten() As List(Of Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal value As List(Of Profilart))
+        Set(ByVal value As List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
@@ -123,7 +123,7 @@ Partial Public Class Schienentyp
     ''' The icon name gets ".bmp" appended here, but ReadXMLSelect stores the read value unchanged,
     ''' so XML must hold the name with its extension.
     ''' </summary>
-    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
         MyBase.New()
 
         m_StatikWerteTabelle = p_Spannweitentabelle
@@ -140,7 +140,7 @@ Partial Public Class Schienentyp
     Public Overrides Function ReadXMLSelect(ByVal reader As System.Xml.XmlReader) As Boolean
 
         Dim loNodeName As String
-        Dim lo_art As Profilart
+        Dim lo_art As Galnelio.Typ.Profilart
 
         loNodeName = reader.LocalName
 
@@ -158,7 +158,7 @@ Partial Public Class Schienentyp
             Case c_XML_ELEMENT_NAMERESOURCESTREAMICON
                 m_NameResourceStreamIcon = CType(reader.ReadElementString(), String)
             Case c_XML_ELEMENT_LISTE_ARTEN
-                m_Arten = New List(Of Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 ' These step past the opening Arten tag and the node after it. The loop then
                 ' collects Art elements up to the closing tag.
                 reader.Read()
@@ -167,7 +167,7 @@ Partial Public Class Schienentyp
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse accepts the numeric text that WriteXml writes for each entry,
                         ' as well as member names.
-                        lo_art = CType([Enum].Parse(GetType(Profilart), reader.ReadElementString()), Profilart)
+                        lo_art = CType([Enum].Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString()), Galnelio.Typ.Profilart)
                         Arten.Add(lo_art)
                     ElseIf reader.LocalName.Equals(String.Empty) Then
                         reader.Read()
@@ -204,7 +204,7 @@ Partial Public Class Schienentyp
             ' treats Nothing and an empty list as different.
             If Arten.Count > 0 Then
                 writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-                For Each l_art As Profilart In Arten
+                For Each l_art As Galnelio.Typ.Profilart In Arten
                     writer.WriteElementString(c_XML_ELEMENT_ART, Xml.XmlConvert.ToString(CType(l_art, Int32)))
                 Next
                 writer.WriteEndElement()

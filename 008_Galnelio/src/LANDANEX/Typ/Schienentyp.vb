@@ -63,12 +63,12 @@ Partial Public Class Schienentyp
     End Property
 
     ''' <summary> Profilart </summary>
-    Private m_Arten As List(Of Profilart)
-    Public Property Arten() As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal Value As List(Of Profilart))
+        Set(ByVal Value As List(Of Galnelio.Typ.Profilart))
             m_Arten = Value
         End Set
     End Property
@@ -117,7 +117,7 @@ Partial Public Class Schienentyp
         End Set
     End Property
 
-    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
         MyBase.New()
         m_StatikWerteTabelle = p_Spannweitentabelle
         m_Arten = p_Arten
@@ -158,7 +158,7 @@ Partial Public Class Schienentyp
                 m_StatikWerteTabelle.ReadXml(p_Reader)
 
             Case c_XML_ELEMENT_LISTE_ARTEN
-                m_Arten = New List(Of Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 ' Steps past the Arten start element and the node after it before looking for Art
                 ' children.
                 p_Reader.Read()
@@ -167,7 +167,7 @@ Partial Public Class Schienentyp
                     If p_Reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Kinds are written as integers, and Enum.Parse accepts numeric strings.
                         ' Renumbering Profilart therefore changes the meaning of saved files.
-                        Dim Art As Profilart = CType(System.Enum.Parse(GetType(Profilart), CStr(p_Reader.ReadElementString())), Profilart)
+                        Dim Art As Galnelio.Typ.Profilart = CType(System.Enum.Parse(GetType(Galnelio.Typ.Profilart), CStr(p_Reader.ReadElementString())), Galnelio.Typ.Profilart)
                         Arten.Add(Art)
                     ElseIf p_Reader.LocalName.Equals(String.Empty) Then
                         p_Reader.Read()
@@ -214,7 +214,7 @@ Partial Public Class Schienentyp
         ' Arten
         If Not Arten Is Nothing AndAlso Arten.Count > 0 Then
             p_Writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            For Each Art As Profilart In Me.Arten
+            For Each Art As Galnelio.Typ.Profilart In Me.Arten
                 p_Writer.WriteElementString(c_XML_ELEMENT_ART, System.Xml.XmlConvert.ToString(CInt(Art)))
             Next
             p_Writer.WriteEndElement()

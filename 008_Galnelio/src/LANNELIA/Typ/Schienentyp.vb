@@ -71,16 +71,16 @@ Namespace LANNELIA.Typ
         ''' <remarks>
         ''' Enthaelt Winkelbefestigung und Anbindung
         ''' </remarks>
-        Private m_Arten As List(Of Profilart)
+        Private m_Arten As List(Of Galnelio.Typ.Profilart)
 
         ''' <summary>
         ''' Liste mit Arten von Modulbefestigung, z.B. Attika, Winkel für Schloss, Kleiner Winkel, Grosser Winkel, Anbindung, Beidseitig, Einseitig, Suedausrichtung, Ostwest
         ''' </summary>
-        Public Property Arten() As List(Of Profilart)
+        Public Property Arten() As List(Of Galnelio.Typ.Profilart)
             Get
                 Return m_Arten
             End Get
-            Set(ByVal value As List(Of Profilart))
+            Set(ByVal value As List(Of Galnelio.Typ.Profilart))
                 m_Arten = value
             End Set
         End Property
@@ -174,7 +174,7 @@ Namespace LANNELIA.Typ
 #Region "Konstruktor"
 
 
-        Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+        Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
             m_StatikWerteTabelle = p_Spannweitentabelle
             m_Arten = p_Arten
             m_Name = p_Name
@@ -221,7 +221,7 @@ Namespace LANNELIA.Typ
             Const EM_NAME As String = "Name"
 
             Const EM_NAME_WERTE_ICON As String = "NameResourceStreamIcon"
-            Dim A As Profilart
+            Dim A As Galnelio.Typ.Profilart
 
             elementName = reader.LocalName
 
@@ -231,7 +231,7 @@ Namespace LANNELIA.Typ
                     m_StatikWerteTabelle.ReadXml(reader)
 
                 Case c_XML_ELEMENT_LISTE_ARTEN
-                    m_Arten = New List(Of Profilart)
+                    m_Arten = New List(Of Galnelio.Typ.Profilart)
                     ' The two reads move off the Arten start tag towards the first child. The loop
                     ' then runs until the Arten end tag.
                     reader.Read()
@@ -241,7 +241,7 @@ Namespace LANNELIA.Typ
                             ' WriteXml stores each kind as its integer value, and Enum.Parse
                             ' accepts numeric text, so "2" gives the member with value 2. Text
                             ' that matches no member throws ArgumentException.
-                            A = CType(System.Enum.Parse(GetType(Profilart), reader.ReadElementString), Profilart)
+                            A = CType(System.Enum.Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString), Galnelio.Typ.Profilart)
                             Arten.Add(A)
                         ElseIf reader.LocalName.Equals(String.Empty) Then
                             reader.Read()
@@ -296,7 +296,7 @@ Namespace LANNELIA.Typ
             ' before, and that is Nothing for a fresh object.
             If Me.Arten IsNot Nothing AndAlso Me.Arten.Count > 0 Then
                 writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-                For Each A As Profilart In Me.Arten
+                For Each A As Galnelio.Typ.Profilart In Me.Arten
                     writer.WriteElementString(c_XML_ELEMENT_ART, System.Xml.XmlConvert.ToString(CInt(A)))
                 Next
                 writer.WriteEndElement()

@@ -36,7 +36,7 @@ Namespace Lanvotra.Typ
 
     ' Eigenschaften
     Private m_StatikWerteTabelle As StatikWerteTabelle
-    Private m_Arten As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
     Private m_Name As IArtikelText
     Private m_Kabelkanal As Boolean
     Private m_Bezeichnung As String
@@ -72,11 +72,11 @@ Namespace Lanvotra.Typ
       End Set
     End Property
 
-    Public Property Arten() As List(Of Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
       Get
         Return m_Arten
       End Get
-      Set(value As List(Of Profilart))
+      Set(value As List(Of Galnelio.Typ.Profilart))
         m_Arten = value
       End Set
     End Property
@@ -114,7 +114,7 @@ Namespace Lanvotra.Typ
       End Set
     End Property
 
-    Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
       m_StatikWerteTabelle = p_Spannweitentabelle
       m_Arten = p_Arten
       m_Name = p_Name
@@ -149,7 +149,7 @@ Namespace Lanvotra.Typ
     End Function
 
     Public Overrides Function ReadXMLSelect(ByVal reader As XmlReader) As Boolean
-      Dim r_Profilart As Profilart
+      Dim r_Profilart As Galnelio.Typ.Profilart
 
       Select Case reader.LocalName
         Case c_XML_ELEMENT_NAME
@@ -166,7 +166,7 @@ Namespace Lanvotra.Typ
           m_NameResourceStreamIcon = reader.ReadElementString()
 
         Case c_XML_ELEMENT_LISTE_ARTEN
-          m_Arten = New List(Of Profilart)
+          m_Arten = New List(Of Galnelio.Typ.Profilart)
           ' These calls move past the Arten start tag; the loop then runs until the closing Arten
           ' end tag.
           reader.Read()
@@ -175,7 +175,7 @@ Namespace Lanvotra.Typ
             If reader.LocalName = c_XML_ELEMENT_ART Then
               ' WriteXml stores each kind as its integer value, and Enum.Parse accepts that
               ' numeric text as well as enum names.
-              r_Profilart = CType([Enum].Parse(GetType(Profilart), reader.ReadElementString()), Integer)
+              r_Profilart = CType([Enum].Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString()), Integer)
               Me.Arten.Add(r_Profilart)
             ElseIf reader.LocalName.Equals(String.Empty) Then
               reader.Read()
@@ -214,7 +214,7 @@ Namespace Lanvotra.Typ
       If Not Arten Is Nothing Then
         If Arten.Count > 0 Then
           writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-          For Each r_Art As Profilart In Arten
+          For Each r_Art As Galnelio.Typ.Profilart In Arten
             writer.WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(CInt(r_Art)))
           Next
           writer.WriteEndElement()

@@ -47,12 +47,12 @@ Namespace MiveTro.Typ
 				m_StatikWerteTabelle = value
 			End Set
 		End Property
-		Private m_Arten As List(Of Profilart)
-		Public Property Arten As List(Of Profilart)
+		Private m_Arten As List(Of Galnelio.Typ.Profilart)
+		Public Property Arten As List(Of Galnelio.Typ.Profilart)
 			Get
 				Return m_Arten
 			End Get
-			Set(value As List(Of Profilart))
+			Set(value As List(Of Galnelio.Typ.Profilart))
 				m_Arten = value
 			End Set
 		End Property
@@ -94,7 +94,7 @@ Namespace MiveTro.Typ
 		End Property
 #End Region
 
-		Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+		Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
 			MyBase.New()
 
 			m_StatikWerteTabelle = p_Spannweitentabelle
@@ -121,14 +121,14 @@ Namespace MiveTro.Typ
 		End Function
 
 		Public Overrides Function ReadXMLSelect(ByVal reader As System.Xml.XmlReader) As Boolean
-			Dim art As Profilart
+			Dim art As Galnelio.Typ.Profilart
 
 			Select Case reader.LocalName
 				Case c_XML_ELEMENT_STATIKWERTETABELLE
 					m_StatikWerteTabelle = New StatikWerteTabelle()
 					m_StatikWerteTabelle.ReadXml(reader)
 				Case c_XML_ELEMENT_LISTE_ARTEN
-					m_Arten = New List(Of Profilart)
+					m_Arten = New List(Of Galnelio.Typ.Profilart)
 					reader.Read()
 					reader.Read()
 					' Whitespace nodes have an empty LocalName and are skipped. The first end
@@ -141,7 +141,7 @@ Namespace MiveTro.Typ
 						If (reader.LocalName = c_XML_ELEMENT_ART) Then
 							' WriteXml stores each kind as an integer. Enum.Parse accepts numeric
 							' strings as well as member names, so both forms load.
-							art = CType([Enum].Parse(GetType(Profilart), reader.ReadElementString), Profilart)
+							art = CType([Enum].Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString), Galnelio.Typ.Profilart)
 							Arten.Add(art)
 						ElseIf (reader.LocalName.Equals(String.Empty)) Then
 							reader.Read()
@@ -179,7 +179,7 @@ Namespace MiveTro.Typ
 				' which is Nothing for a fresh instance.
 				If (Arten.Count > 0) Then
 					writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-					For Each Art As Profilart In Arten
+					For Each Art As Galnelio.Typ.Profilart In Arten
 						writer.WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(CInt(Art)))
 					Next
 					writer.WriteEndElement()

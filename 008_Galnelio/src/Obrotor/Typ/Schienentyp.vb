@@ -126,7 +126,7 @@ Partial Public Class Schienentyp
     ''' <remarks>
     ''' </remarks>
     <CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2214")> _
-    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As System.Collections.Generic.List(Of Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As System.Collections.Generic.List(Of Galnelio.Typ.Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
         MyBase.New()
 
         Me.m_StatikWerteTabelle = p_Spannweitentabelle

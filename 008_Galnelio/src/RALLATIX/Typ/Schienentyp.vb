@@ -139,7 +139,7 @@ Partial Public Class Schienentyp
     Public Const c_1zu200Zusatz As String = "_1zu200"
 
     Private m_StatikWerteTabelle As StatikWerteTabelle
-    Private m_Arten As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
     Private m_Name As Galnelio.Interface.Artikel.IArtikelText
     Private m_Kabelkanal As Boolean
     Private m_Bezeichnung As String
@@ -185,11 +185,11 @@ Partial Public Class Schienentyp
     ''' <summary>
     ''' Liste mit den Montageschienenarten (Verklemmschiene, Alu-Satteldach, Metalldach, ...)
     ''' </summary>
-    Public Property Arten() As List(Of Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal value As List(Of Profilart))
+        Set(ByVal value As List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
@@ -245,7 +245,7 @@ Partial Public Class Schienentyp
 
 #Region "Methoden"
 
-    Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
         MyBase.New()
 
         m_StatikWerteTabelle = p_Spannweitentabelle
@@ -360,7 +360,7 @@ Partial Public Class Schienentyp
     ''' class consumed the element, otherwise the base class decides.
     ''' </summary>
     Public Overloads Overrides Function ReadXMLSelect(ByVal reader As System.Xml.XmlReader) As Boolean
-        Dim l_Art As Profilart
+        Dim l_Art As Galnelio.Typ.Profilart
         Dim elementKey As String
 
         elementKey = reader.LocalName
@@ -374,7 +374,7 @@ Partial Public Class Schienentyp
             Case c_XML_ELEMENT_LISTE_ARTEN
 
                 ' ### Liste
-                m_Arten = New List(Of Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 ' The two reads step off the Arten start tag onto its first child. The loop then
                 ' skips nameless nodes such as whitespace until the closing Arten tag.
                 reader.Read()
@@ -384,7 +384,7 @@ Partial Public Class Schienentyp
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse accepts the integer form that WriteXml produces as well as
                         ' member names. It throws on text that is neither.
-                        l_Art = CType(System.Enum.Parse(GetType(Profilart), reader.ReadElementString), Profilart)
+                        l_Art = CType(System.Enum.Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString), Galnelio.Typ.Profilart)
                         Arten.Add(l_Art)
                     ElseIf reader.LocalName.Equals(String.Empty) Then
                         reader.Read()
@@ -437,7 +437,7 @@ Partial Public Class Schienentyp
         ' was before the read.
         If Arten IsNot Nothing AndAlso Arten.Count > 0 Then
             writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            For Each l_Art As Profilart In Arten
+            For Each l_Art As Galnelio.Typ.Profilart In Arten
                 ' Profilart is stored by its integer value. Renaming enum members keeps saved
                 ' files readable, but renumbering them does not.
                 writer.WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(CType(l_Art, Integer)))

@@ -45,7 +45,7 @@ Namespace Renvotro.Typ
 #End Region
 
         Private m_StatikWerteTabelle As Galnelio.Statik.StatikWerteTabelle
-        Private m_Arten As List(Of Profilart)
+        Private m_Arten As List(Of Galnelio.Typ.Profilart)
         Private m_Name As Galnelio.Interface.Artikel.IArtikelText
         Private m_Kabelkanal As Boolean
         Private m_Bezeichnung As String
@@ -73,11 +73,11 @@ Namespace Renvotro.Typ
             End Set
         End Property
 
-        Public Property Arten As List(Of Profilart)
+        Public Property Arten As List(Of Galnelio.Typ.Profilart)
             Get
                 Return m_Arten
             End Get
-            Set(value As List(Of Profilart))
+            Set(value As List(Of Galnelio.Typ.Profilart))
                 m_Arten = value
             End Set
         End Property
@@ -127,7 +127,7 @@ Namespace Renvotro.Typ
         ''' <param name="p_Name">Name des Schienentyp</param>
         ''' <param name="p_Bezeichnung">Typbezeichnung</param>
         ''' <param name="p_NameResourceStreamIcon">Anhang für die Ikone</param>
-        Public Sub New(p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, p_Arten As List(Of Profilart), p_Name As Galnelio.Interface.Artikel.IArtikelText, p_Kabelkanal As Boolean, p_Bezeichnung As String,
+        Public Sub New(p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, p_Arten As List(Of Galnelio.Typ.Profilart), p_Name As Galnelio.Interface.Artikel.IArtikelText, p_Kabelkanal As Boolean, p_Bezeichnung As String,
                        p_NameResourceStreamIcon As String)
             '' Injection
             m_StatikWerteTabelle = p_Spannweitentabelle
@@ -174,7 +174,7 @@ Namespace Renvotro.Typ
                         m_StatikWerteTabelle.ReadXml(p_Reader)
 
                     Case c_XML_ELEMENT_LISTE_ARTEN
-                        m_Arten = New List(Of Profilart)()
+                        m_Arten = New List(Of Galnelio.Typ.Profilart)()
                         ' The two Reads step off the Arten start element before the loop. The Read
                         ' after the loop moves past the closing element.
                         .Read()
@@ -185,7 +185,7 @@ Namespace Renvotro.Typ
                             If .LocalName = c_XML_ELEMENT_ART Then
                                 ' WriteXml stores the numeric enum value. Enum.Parse accepts both
                                 ' numbers and member names, and throws on text that is neither.
-                                Dim TypArt As Profilart = CType([Enum].Parse(GetType(Profilart), .ReadElementString()), Profilart)
+                                Dim TypArt As Galnelio.Typ.Profilart = CType([Enum].Parse(GetType(Galnelio.Typ.Profilart), .ReadElementString()), Galnelio.Typ.Profilart)
                                 Me.Arten.Add(TypArt)
                             ElseIf .LocalName.Equals(String.Empty) Then
                                 .Read()
@@ -236,7 +236,7 @@ Namespace Renvotro.Typ
                     ' it was before reading.
                     If Me.Arten.Count > 0 Then
                         .WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-                        For Each TypArt As Profilart In Me.Arten
+                        For Each TypArt As Galnelio.Typ.Profilart In Me.Arten
                             .WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(CInt(TypArt)))
                         Next
                         .WriteEndElement()

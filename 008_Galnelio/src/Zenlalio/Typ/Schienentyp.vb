@@ -71,12 +71,12 @@ Partial Public Class Schienentyp
     End Property
 
 
-    Private m_Arten As List(Of Profilart)
-    Public Property Arten() As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal value As List(Of Profilart))
+        Set(ByVal value As List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
@@ -128,7 +128,7 @@ Partial Public Class Schienentyp
 
     Public Sub New( _
         ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, _
-        ByVal p_Arten As List(Of Profilart), _
+        ByVal p_Arten As List(Of Galnelio.Typ.Profilart), _
         ByVal p_Name As IArtikelText, _
         ByVal p_Kabelkanal As Boolean, _
         ByVal p_Bezeichnung As String, _
@@ -151,7 +151,7 @@ Partial Public Class Schienentyp
 
     Public Overrides Function ReadXMLSelect(ByVal reader As XmlReader) As Boolean
         Dim elementName As String
-        Dim art As Profilart
+        Dim art As Galnelio.Typ.Profilart
         elementName = reader.LocalName
         Select Case elementName
 
@@ -160,7 +160,7 @@ Partial Public Class Schienentyp
                 m_StatikWerteTabelle.ReadXml(reader)
 
             Case c_XML_ELEMENT_LISTE_ARTEN
-                m_Arten = New List(Of Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 ' The first Read moves past the Arten start tag, and the second moves past the
                 ' node after it. The loop then begins at an Art element or at the closing tag.
                 reader.Read()
@@ -169,7 +169,7 @@ Partial Public Class Schienentyp
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse accepts the numeric text that WriteXml writes at 206, so both
                         ' sides must keep the integer form.
-                        art = CType([Enum].Parse(GetType(Profilart), reader.ReadElementString()), Profilart)
+                        art = CType([Enum].Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString()), Galnelio.Typ.Profilart)
                         Arten.Add(art)
                     ElseIf reader.LocalName.Equals(String.Empty) Then
                         reader.Read()
@@ -216,7 +216,7 @@ Partial Public Class Schienentyp
         ' different.
         If Not Arten Is Nothing AndAlso Arten.Count > 0 Then
             writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            Dim art As Profilart
+            Dim art As Galnelio.Typ.Profilart
             For Each art In Arten
                 writer.WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(CInt(art)))
             Next

@@ -50,12 +50,12 @@ Partial Public Class Schienentyp
             m_StatikWerteTabelle = value
         End Set
     End Property
-    Private m_Arten As List(Of Profilart)
-    Public Property Arten() As List(Of Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal value As List(Of Profilart))
+        Set(ByVal value As List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
@@ -96,7 +96,7 @@ Partial Public Class Schienentyp
         End Set
     End Property
 
-    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
+    Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, ByVal p_Arten As List(Of Galnelio.Typ.Profilart), ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, ByVal p_Kabelkanal As Boolean, ByVal p_Bezeichnung As String, ByVal p_NameResourceStreamIcon As String)
         MyBase.New()
         m_StatikWerteTabelle = p_Spannweitentabelle
         m_Arten = p_Arten
@@ -126,7 +126,7 @@ Partial Public Class Schienentyp
             Case c_XML_ELEMENT_NAMERESOURCESTREAMICON
                 m_NameResourceStreamIcon = reader.ReadElementString
             Case c_XML_ELEMENT_LISTE_ARTEN
-                m_Arten = New List(Of Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 reader.Read() '<Arten>
                 reader.Read()
                 ' ReadElementString moves past each closing </Art> tag. Whitespace nodes have an
@@ -136,7 +136,7 @@ Partial Public Class Schienentyp
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse throws ArgumentException for text that is neither a Profilart
                         ' member name nor a number.
-                        Dim art As Profilart = [Enum].Parse(GetType(Profilart), reader.ReadElementString) '<Art>Standard</Art>'
+                        Dim art As Galnelio.Typ.Profilart = [Enum].Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString) '<Art>Standard</Art>'
                         Arten.Add(art)
                     ElseIf reader.LocalName.Equals(String.Empty) Then
                         reader.Read()
@@ -172,7 +172,7 @@ Partial Public Class Schienentyp
         End If
         If Arten IsNot Nothing AndAlso Arten.Count > 0 Then
             writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            For Each art As Profilart In Arten
+            For Each art As Galnelio.Typ.Profilart In Arten
                 ' The enum is converted to its numeric value here. The reader's Enum.Parse accepts
                 ' that numeric form.
                 writer.WriteElementString(c_XML_ELEMENT_ART, XmlConvert.ToString(art))

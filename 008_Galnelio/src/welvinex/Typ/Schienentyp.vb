@@ -166,7 +166,7 @@ Partial Public Class Schienentyp
         ' empty list.
         If Not Arten Is Nothing AndAlso Arten.Count > 0 Then
             writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            For Each buffer As Profilart In Arten
+            For Each buffer As Galnelio.Typ.Profilart In Arten
                 writer.WriteElementString(c_XML_ELEMENT_ART, System.Xml.XmlConvert.ToString(CInt(buffer)))
             Next
             writer.WriteEndElement()
