@@ -21,7 +21,7 @@ Partial Module GestellsystemFunktionen
     Public Sub UeberkragungKoriegierenEinlagig(ByVal p_ListeModule As List(Of PVModul), _
                                                ByVal p_Richtung As Object, _
                                                ByRef Schienen As List(Of Rail), _
-                                               ByVal GesamteDachkonstruktionAufDach As List(Of Dachkonstruktion), _
+                                               ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), _
                                                ByVal ModulausrichtungHochkant As Boolean, _
                                                ByVal DachKonstruktionenAusrichtungVertikal As Boolean, _
                                                ByVal ArtDerDachkonstruktion As Object, _
@@ -61,7 +61,7 @@ Partial Module GestellsystemFunktionen
                     ' Each row list is created together with its first module, so index 0 always
                     ' exists. Only that first module's neighbour flag and position decide for the
                     ' whole row.
-                    Dim DKAufSchienenhoehe As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     ' If no roof structure element is found at that position, the row stays
                     ' unchanged.
                     If DKAufSchienenhoehe Is Nothing = False Then
@@ -113,7 +113,7 @@ Partial Module GestellsystemFunktionen
                 If ueberpruefeneModulreihe(0).hatRechtenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.RECHTS Then
                     ' The lookup point is the row's right edge minus the rail width converted from
                     ' metres, so a width of 0.04 m subtracts 4 cm.
-                    Dim DKAufSchienenhoehe As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Right_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Right_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If DKAufSchienenhoehe Is Nothing = False Then
                         For Each modul As PVModul In ueberpruefeneModulreihe
 
@@ -148,7 +148,7 @@ Partial Module GestellsystemFunktionen
                 ' Jeweils pruefen, ob das Modul in der Horizontalen Auflage hat, Schiene geht rueber, dann verlaengere Schiene
                 ' Zuerst: oben
                 If ueberpruefeneModulreihe(0).hatOberenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.OBEN Then
-                    Dim DKAufSchienenhoehe As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If DKAufSchienenhoehe Is Nothing = False Then
                         For Each modul As PVModul In ueberpruefeneModulreihe
 
@@ -188,7 +188,7 @@ Partial Module GestellsystemFunktionen
 
                     ' As on the right side, the rail width in centimetres is subtracted from the
                     ' row's bottom edge before the lookup.
-                    Dim DKAufSchienenhoehe As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Bottom_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Bottom_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
 
                     If DKAufSchienenhoehe Is Nothing = False Then
                         For Each modul As PVModul In ueberpruefeneModulreihe

@@ -29,7 +29,7 @@ Friend Module GestellsystemFunktionen
     ''' </summary>
     Public Sub UeberkragungKoriegierenKreuzverbund(ByVal p_ListeModule As List(Of PVModul),
                                                    p_Richtung, ByVal GrundtraegerSchienen As List(Of Rail), ByVal ModultraegerSchienen As List(Of Rail),
-                                                   ByVal GesamteDachkonstruktionAufDach As List(Of Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean,
+                                                   ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean,
                                                    ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion, ByVal Schienenbreite_m As Decimal,
                                                    ByVal BreiteDachkonstruktion_m As Decimal,
                                                    ByVal skalierungsFaktor As Single, ByVal RoofElemente, ByVal nachLinksVerlaengertePvms As List(Of PVModul),
@@ -71,7 +71,7 @@ Friend Module GestellsystemFunktionen
                     'wenn ganz links die Schiene ueberkragt
                     'DAch und Typ der Dachkonstruktion
                     'ueberprüfen ob die dachkonstruktionen auf denen Die grundschienen befestigt wurden zentriert unter die grund- und modultraegerschienen befestigt wurden
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     ' Modulfeld(0) always exists because a group is only created together with its
                     ' first module. Its neighbour flag stands for the whole group. If no roof
                     ' structure is found at the edge, the group is left unchanged and is not
@@ -114,7 +114,7 @@ Friend Module GestellsystemFunktionen
                 If Modulfeld(0).hatRechtenNachbar = False AndAlso DirectCast(p_Richtung, Richtung) = Richtung.RECHTS Then
                     ' Schienenbreite_m times 100 turns metres into centimetres. Example: Right_cm
                     ' 500 with a 0.04 m rail looks up the structure at 496.
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Right_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Right_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
                     If Not DachkonstruktionUnterGrundschienen Is Nothing Then
                         setzeGrundSchienenParalellZurDk(DachkonstruktionUnterGrundschienen, Modulfeld, GrundtraegerSchienen, Schienenbreite_m, BreiteDachkonstruktion_m, skalierungsFaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 0.0)
@@ -143,7 +143,7 @@ Friend Module GestellsystemFunktionen
                 If DirectCast(p_Richtung, Richtung) = Richtung.OBEN Then
                     ' This branch does not check the neighbour flags, so every column is treated.
                     ' The base rails are extended directly, without being centred first.
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal,
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
 
                     If Not DachkonstruktionUnterGrundschienen Is Nothing Then
@@ -174,7 +174,7 @@ Friend Module GestellsystemFunktionen
 
                 ' p_Richtung holds one value, so at most one of the two blocks runs per group.
                 If DirectCast(p_Richtung, Richtung) = Richtung.UNTEN Then
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Bottom_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Bottom_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
 
                     If Not DachkonstruktionUnterGrundschienen Is Nothing Then
@@ -201,7 +201,7 @@ Friend Module GestellsystemFunktionen
                 If Modulfeld(0).hatOberenNachbar = False AndAlso DirectCast(p_Richtung, Richtung) = Richtung.OBEN Then
                     'wenn Oberkannte ueberkragt
                     'DAch und Typ der Dachkonstruktion
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal,
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
                     If Not DachkonstruktionUnterGrundschienen Is Nothing Then
                         'zentrieren der Schienen unter der dachkonstruktion
@@ -234,7 +234,7 @@ Friend Module GestellsystemFunktionen
                 If Modulfeld(0).hatUnterenNachbar = False AndAlso DirectCast(p_Richtung, Richtung) = Richtung.UNTEN Then
 
 
-                    Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Bottom_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
+                    Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Bottom_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
                     If Not DachkonstruktionUnterGrundschienen Is Nothing Then
                         'zentrieren der Schienen unter der dachkonstruktion
@@ -267,7 +267,7 @@ Friend Module GestellsystemFunktionen
                 If DachKonstruktionenAusrichtungVertikal = True Then
                     'nur ueberkragung links tun
                     If DirectCast(p_Richtung, Richtung) = Richtung.LINKS Then
-                        Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal,
+                        Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
 
                         If Not DachkonstruktionUnterGrundschienen Is Nothing Then
@@ -297,7 +297,7 @@ Friend Module GestellsystemFunktionen
                     If DirectCast(p_Richtung, Richtung) = Richtung.RECHTS Then
                         ' Looks up the structure one rail width inside the right module edge, as
                         ' in the upright case.
-                        Dim DachkonstruktionUnterGrundschienen As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Right_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
+                        Dim DachkonstruktionUnterGrundschienen As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Modulfeld(0).Right_cm - Convert.ToSingle(Schienenbreite_m * 100), False, DachKonstruktionenAusrichtungVertikal,
                                                                             ArtDerDachkonstruktion)
                         If Not DachkonstruktionUnterGrundschienen Is Nothing Then
 

@@ -19,7 +19,7 @@ Partial Module GestellsystemFunktionen
     ''' PVModul.VerlaengernMoeglich. An empty module list, or a module with no structure found at
     ''' its edge, leaves that value unchanged.
     ''' </summary>
-    Public Sub fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(ByVal p_ListeModule As List(Of PVModul), ByVal GrundtraegerSchienen As List(Of Rail), ByVal ModultraegerSchienen As List(Of Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal outofroof As Object)
+    Public Sub fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(ByVal p_ListeModule As List(Of PVModul), ByVal GrundtraegerSchienen As List(Of Rail), ByVal ModultraegerSchienen As List(Of Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal outofroof As Object)
 
         ' Groups are keyed by the exact Left_cm in portrait layout and by the exact Top_cm
         ' otherwise. Modules whose coordinate differs even slightly fall into separate groups.
@@ -58,7 +58,7 @@ Partial Module GestellsystemFunktionen
                         If Not curMod.hatLinkenNachbar Then
                             ' If no structure is found at this position, the module is skipped and
                             ' keeps its previous state.
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curModultraegerSchiene As Rail In getModultraegerUnterModul(ModultraegerSchienen, curMod)
                                     If Abs(curModultraegerSchiene.Left_cm - curDachkontruktion.left_cm) >= 0 Then
@@ -101,7 +101,7 @@ Partial Module GestellsystemFunktionen
                             ' The lookup point is moved inward by one rail width, converted from
                             ' metres to cm. For example, Right_cm = 500 and Schienenbreite_m =
                             ' 0.04 give a lookup at 496 cm.
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curModultraegerSchiene As Rail In getModultraegerUnterModul(ModultraegerSchienen, curMod)
                                     If Abs(curModultraegerSchiene.Right_cm - curDachkontruktion.right_cm) >= 0 Then
@@ -151,7 +151,7 @@ Partial Module GestellsystemFunktionen
 
                     For Each curMod As PVModul In key
                         If Not curMod.hatOberenNachbar Then
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 ' Only base rails in direction OBEN are requested; 1.1 is passed
                                 ' through to getGrundtraegerUnterModul unchanged.
@@ -180,7 +180,7 @@ Partial Module GestellsystemFunktionen
                         If Not curMod.hatUnterenNachbar Then
                             ' As with the right edge, the lookup point is moved up by one rail
                             ' width from the module bottom.
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curGrundTraeger As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, curMod, Richtung.UNTEN, 1.1)
                                     If Abs(curGrundTraeger.Bottom_cm - curDachkontruktion.Bottom_cm(True)) >= 0 Then
@@ -223,7 +223,7 @@ Partial Module GestellsystemFunktionen
 
                     For Each curMod As PVModul In key
                         If Not curMod.hatOberenNachbar Then
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curModultraegerSchiene As Rail In getModultraegerUnterModul(ModultraegerSchienen, curMod)
                                     If Abs(curModultraegerSchiene.Top_cm - curDachkontruktion.top_cm(True)) >= 0 Then
@@ -246,7 +246,7 @@ Partial Module GestellsystemFunktionen
 
                     For Each curMod As PVModul In key
                         If Not curMod.hatUnterenNachbar Then
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curModultraegerSchiene As Rail In getModultraegerUnterModul(ModultraegerSchienen, curMod)
                                     If Abs(curModultraegerSchiene.Bottom_cm - curDachkontruktion.Bottom_cm(True)) >= 0 Then
@@ -286,7 +286,7 @@ Partial Module GestellsystemFunktionen
 
                     For Each curMod As PVModul In key
                         If Not curMod.hatLinkenNachbar Then
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 ' Only base rails in direction LINKS are requested here, and
                                 ' RECHTS in the second loop.
@@ -311,7 +311,7 @@ Partial Module GestellsystemFunktionen
 
                     For Each curMod As PVModul In key
                         If Not curMod.hatRechtenNachbar Then
-                            Dim curDachkontruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                            Dim curDachkontruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, curMod.Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                             If curDachkontruktion IsNot Nothing Then
                                 For Each curGrundTraeger As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, curMod, Richtung.RECHTS, 1.1)
                                     If Abs(curGrundTraeger.Right_cm - curDachkontruktion.right_cm) >= 0 Then

@@ -38,26 +38,26 @@ Partial Friend Module GestellsystemFunktionen
     ''' <param name="nachUntenVerlaengertePvms">Nach unten verlängerte Pvms.</param>
     ''' <param name="nachObenVerlaengertePvms">Nach oben verlängerte Pvms.</param>
     <System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
-    Public Sub UeberkragungKoriegierenEinlegesystem(ByVal p_ListeModule As List(Of PVModul), ByVal p_Richtung As Object, ByVal GrundtraegerSchienen As List(Of Controls.Rail), ByVal EinlegesSchienen As List(Of Controls.Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal nachLinksVerlaengertePvms As List(Of PVModul), ByVal nachRechtsVerlaengertePvms As List(Of PVModul), ByVal nachUntenVerlaengertePvms As List(Of PVModul), ByVal nachObenVerlaengertePvms As List(Of PVModul))
+    Public Sub UeberkragungKoriegierenEinlegesystem(ByVal p_ListeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Richtung As Object, ByVal GrundtraegerSchienen As List(Of Controls.Rail), ByVal EinlegesSchienen As List(Of Controls.Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal nachLinksVerlaengertePvms As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal nachRechtsVerlaengertePvms As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal nachUntenVerlaengertePvms As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal nachObenVerlaengertePvms As List(Of Galnelio.Dachzeichnung.Controls.PVModul))
         ' Groups modules by their exact left edge (horizontal insert rails) or top edge
         ' (otherwise); the Double key means that modules differing by any fraction of a centimetre
         ' land in separate groups. The SortedList visits groups in ascending coordinate order.
-        Dim pvmZuordnungReihen As New SortedList(Of Double, List(Of PVModul))
-        For Each pvm As PVModul In p_ListeModule
+        Dim pvmZuordnungReihen As New SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             ' The rail orientation is read only from the first insert rail and applies to every
             ' module; an empty EinlegesSchienen list throws ArgumentOutOfRangeException here.
             If EinlegesSchienen(0).istHorizontal Then
-                If Not pvmZuordnungReihen.ContainsKey(pvm.Left_cm) Then pvmZuordnungReihen.Add(pvm.Left_cm, New List(Of PVModul))
+                If Not pvmZuordnungReihen.ContainsKey(pvm.Left_cm) Then pvmZuordnungReihen.Add(pvm.Left_cm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                 pvmZuordnungReihen.Item(pvm.Left_cm).Add(pvm)
             Else
-                If Not pvmZuordnungReihen.ContainsKey(pvm.Top_cm) Then pvmZuordnungReihen.Add(pvm.Top_cm, New List(Of PVModul))
+                If Not pvmZuordnungReihen.ContainsKey(pvm.Top_cm) Then pvmZuordnungReihen.Add(pvm.Top_cm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                 pvmZuordnungReihen.Item(pvm.Top_cm).Add(pvm)
             End If
         Next
 
         ' Each group holds at least one module, because a list is created only when its first
         ' module is added, so Reihe(0) always exists.
-        For Each Reihe As List(Of PVModul) In pvmZuordnungReihen.Values
+        For Each Reihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In pvmZuordnungReihen.Values
 
             ' Four cases follow from the insert-rail orientation and the beam orientation. Only
             ' the two cases that extend across the beams check neighbours and call
@@ -70,13 +70,13 @@ Partial Friend Module GestellsystemFunktionen
                     ' The left and top lookups use the module edge directly with True. The right
                     ' and bottom lookups use the opposite edge reduced by the rail width with
                     ' False.
-                    Dim linkeDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim linkeDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If linkeDK IsNot Nothing Then
 
                         ' nach links verlängern
                         SetzeGrundSchienenParalellZurDK(linkeDK, Reihe, GrundtraegerSchienen, Schienenbreite_m, BreiteDachkonstruktion_m, skalierungsFaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 5)
 
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each es As Rail In getEinlegeSchieneUnterModul(EinlegesSchienen, pvm)
                                 ' An insert rail is lengthened only if the beam lies left of the
                                 ' rail start or within 1 cm of it.
@@ -108,13 +108,13 @@ Partial Friend Module GestellsystemFunktionen
                     ' Schienenbreite_m is in metres and is multiplied by 100 to match the cm
                     ' coordinates. Example: 0.04 m shifts the lookup point 4 cm left of the right
                     ' edge.
-                    Dim rechteDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim rechteDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If rechteDK IsNot Nothing Then
 
                         ' nach rechts verlängern
                         SetzeGrundSchienenParalellZurDK(rechteDK, Reihe, GrundtraegerSchienen, Schienenbreite_m, BreiteDachkonstruktion_m, skalierungsFaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 5)
 
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each mt As Rail In getModultraegerUnterModul(EinlegesSchienen, pvm)
                                 ' Here the module carriers come from getModultraegerUnterModul,
                                 ' not getEinlegeSchieneUnterModul as on the left side.
@@ -138,11 +138,11 @@ Partial Friend Module GestellsystemFunktionen
                 ' No neighbour check in this case: every group is handled when the direction is
                 ' OBEN or UNTEN.
                 If CType(p_Richtung, Base) = Richtung.OBEN Then
-                    Dim obereDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim obereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If (obereDK IsNot Nothing) Then
 
                         ' nach oben verlängern
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each gt As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, pvm, p_Richtung, 1.1)
                                 ' Base rails are lengthened only if their top lies more than 1 cm
                                 ' from the beam top. This is the reverse of the insert-rail test,
@@ -164,9 +164,9 @@ Partial Friend Module GestellsystemFunktionen
 
                 End If
                 If CType(p_Richtung, Base) = Richtung.UNTEN Then
-                    Dim untereDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim untereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If untereDK IsNot Nothing Then
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each gt As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, pvm, p_Richtung, 1.1)
                                 If Abs(gt.Bottom_cm - untereDK.Bottom_cm(True)) > 1 Then
                                     Dim bottomDelta As Single = Abs(pvm.Bottom_cm - untereDK.Bottom_cm(True))
@@ -185,12 +185,12 @@ Partial Friend Module GestellsystemFunktionen
                 ' has a neighbour above.
                 If Not Reihe(0).hatOberenNachbar AndAlso CType(p_Richtung, Base) = Richtung.OBEN Then
 
-                    Dim obereDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim obereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If (obereDK IsNot Nothing) Then
 
                         ' nach oben verlängern
                         SetzeGrundSchienenParalellZurDK(obereDK, Reihe, GrundtraegerSchienen, Schienenbreite_m, BreiteDachkonstruktion_m, skalierungsFaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 5)
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each es As Rail In getEinlegeSchieneUnterModul(EinlegesSchienen, pvm)
                                 If obereDK.top_cm(True) < es.Top_cm OrElse Abs(es.Top_cm - obereDK.top_cm(True)) < 1 Then
                                     Dim topDelta As Single = Abs(pvm.Top_cm - obereDK.top_cm(True))
@@ -209,13 +209,13 @@ Partial Friend Module GestellsystemFunktionen
                 End If
                 If Not Reihe(0).hatUnterenNachbar AndAlso CType(p_Richtung, Base) = Richtung.UNTEN Then
 
-                    Dim untereDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                    Dim untereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If untereDK IsNot Nothing Then
 
                         ' nach unten verlängern
                         SetzeGrundSchienenParalellZurDK(untereDK, Reihe, GrundtraegerSchienen, Schienenbreite_m, BreiteDachkonstruktion_m, skalierungsFaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 5)
 
-                        For Each pvm As PVModul In Reihe
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                             For Each mt As Rail In getModultraegerUnterModul(EinlegesSchienen, pvm)
                                 ' Lengthens when the carrier's bottom lies above the beam bottom
                                 ' or within 1 cm of it. The delta is measured from the module's
@@ -237,11 +237,11 @@ Partial Friend Module GestellsystemFunktionen
                 If DachKonstruktionenAusrichtungVertikal = True Then
                     If CType(p_Richtung, Base) = Richtung.LINKS Then
 
-                        Dim linkeDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                        Dim linkeDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                         If linkeDK IsNot Nothing Then
 
                             ' nach links verlängern
-                            For Each pvm As PVModul In Reihe
+                            For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                                 For Each gt As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, pvm, p_Richtung, 1.1)
                                     ' Left and right lengthening here acts on base rails with the
                                     ' same more-than-1-cm test and no neighbour check.
@@ -260,11 +260,11 @@ Partial Friend Module GestellsystemFunktionen
                     End If
                     If CType(p_Richtung, Base) = Richtung.RECHTS Then
 
-                        Dim rechteDK As Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                        Dim rechteDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                         If rechteDK IsNot Nothing Then
 
                             ' nach rechts verlängern
-                            For Each pvm As PVModul In Reihe
+                            For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
                                 For Each gt As Rail In getGrundtraegerUnterModul(GrundtraegerSchienen, pvm, p_Richtung, 1.1)
                                     If Abs(gt.Right_cm - rechteDK.right_cm) > 1 Then
                                         Dim rightDelta As Single = Abs(pvm.Right_cm - rechteDK.right_cm)

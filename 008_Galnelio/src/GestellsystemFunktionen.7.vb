@@ -13,7 +13,7 @@ Partial Friend Module GestellsystemFunktionen
     ''' is not empty. Its first rail alone decides the orientation for every module.
     ''' </summary>
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
-    Public Sub fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(ByVal p_ListeModule As List(Of PVModul), ByVal GrundtraegerSchienen As List(Of Rail), ByVal EinlegeSchienen As List(Of Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal outofroof As Object)
+    Public Sub fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(ByVal p_ListeModule As List(Of PVModul), ByVal GrundtraegerSchienen As List(Of Rail), ByVal EinlegeSchienen As List(Of Rail), ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal, ByVal BreiteDachkonstruktion_m As Decimal, ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal outofroof As Object)
 
         'Schienen je reihe/spalte sortieren
         Dim ModuleNachSchienen As New SortedList(Of Double, List(Of PVModul))
@@ -130,7 +130,7 @@ Partial Friend Module GestellsystemFunktionen
                     ' In this branch the same values record the top edge as Nach_Links and the
                     ' bottom edge as Nach_Rechts. Combination rules match the left/right branch.
                     If (Not bezugsModul.hatOberenNachbar) Then
-                        Dim DK As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, bezugsModul.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
+                        Dim DK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, bezugsModul.Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                         If DK IsNot Nothing Then
                             ' The base carriers under the module's top edge are tested, since the
                             ' inlay rails run across this direction.

@@ -140,7 +140,7 @@ Partial Public Module ModPVscout
         '1. Nennleistung berechnen
         Dim m_Wert_kW As Double
         Dim m_AnzahlModule As Integer
-        Dim m_PVModul As PVModul
+        Dim m_PVModul As Galnelio.Artikel.PVModul
 
         ' Returns 0 when there is no project, no module or no positive module count.
         If getProjekt() Is Nothing Then Return 0

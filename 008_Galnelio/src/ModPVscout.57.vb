@@ -122,7 +122,7 @@ Partial Public Module ModPVscout
     Public Sub initModulHersteller(ByRef p_comboModulHersteller As Galnelio.Controls.ComboBox)
 
         Dim intIndex As Integer
-        Dim arrPVModule As PVModul() = DirectCast(getPVModulDatabase().getArtikel, PVModul())
+        Dim arrPVModule As Galnelio.Artikel.PVModul() = DirectCast(getPVModulDatabase().getArtikel, Galnelio.Artikel.PVModul())
 
         If arrPVModule Is Nothing = False Then
 
@@ -130,7 +130,7 @@ Partial Public Module ModPVscout
             ' list stays.
             p_comboModulHersteller.Items.Clear()
 
-            For Each modulHersteller As PVModul In arrPVModule
+            For Each modulHersteller As Galnelio.Artikel.PVModul In arrPVModule
 
                 ' Each maker appears once, in the order of its first qualifying module.
                 If Not p_comboModulHersteller.Items.Contains(modulHersteller.getHersteller) Then
@@ -179,14 +179,14 @@ Partial Public Module ModPVscout
     ''' the module database.
     ''' </summary>
     <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
-    Public Sub initModulHersteller(ByVal p_comboModulHersteller As Galnelio.Controls.ComboBox, ByVal p_arrPVModule As PVModul())
+    Public Sub initModulHersteller(ByVal p_comboModulHersteller As Galnelio.Controls.ComboBox, ByVal p_arrPVModule As Galnelio.Artikel.PVModul())
 
         Dim intIndex As Integer
 
         If p_arrPVModule Is Nothing = False Then
             p_comboModulHersteller.Items.Clear()
 
-            For Each m As PVModul In p_arrPVModule
+            For Each m As Galnelio.Artikel.PVModul In p_arrPVModule
 
                 If Not p_comboModulHersteller.Items.Contains(m.getHersteller) Then
                     If m.getLeistung > 0 Then

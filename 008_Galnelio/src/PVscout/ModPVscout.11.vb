@@ -14,14 +14,14 @@ Partial Public Module ModPVscout
 
   Public Sub initModulTypen(ByVal p_comboModulTypen As Galnelio.Controls.ComboBox,
                             ByVal hersteller As String,
-                            ByVal p_arrPVModule() As PVModul)
+                            ByVal p_arrPVModule() As Galnelio.Artikel.PVModul)
 
     ' A Nothing array leaves the combo and its selection untouched.
     If p_arrPVModule IsNot Nothing Then
 
       p_comboModulTypen.Items.Clear()
 
-      For Each m As PVModul In p_arrPVModule
+      For Each m As Galnelio.Artikel.PVModul In p_arrPVModule
 
         If String.Compare(hersteller, m.Hersteller, False) = 0 And p_comboModulTypen.Items.IndexOf(m.Typ) = -1 Then
 
@@ -40,7 +40,7 @@ Partial Public Module ModPVscout
 
         For i As Int32 = 0 To p_comboModulTypen.Items.Count - 1
 
-          Dim modul As PVModul = CType(p_comboModulTypen.Items(i), PVModul)
+          Dim modul As Galnelio.Artikel.PVModul = CType(p_comboModulTypen.Items(i), Galnelio.Artikel.PVModul)
 
           If modul IsNot Nothing Then
 
@@ -72,7 +72,7 @@ Partial Public Module ModPVscout
 
           For i As Int32 = 0 To p_comboModulTypen.Items.Count - 1
 
-            Dim modul As PVModul = CType(p_comboModulTypen.Items(i), PVModul)
+            Dim modul As Galnelio.Artikel.PVModul = CType(p_comboModulTypen.Items(i), Galnelio.Artikel.PVModul)
 
             If modul IsNot Nothing AndAlso String.Equals(g_Projekt.PVModulAuswahl.ModulTyp, modul.Bezeichnung) Then
               p_comboModulTypen.SelectedIndex = i
