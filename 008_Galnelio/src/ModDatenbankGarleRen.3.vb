@@ -15,38 +15,38 @@ Partial Module ModDatenbankGarleRen
             For Each Buegel As Welvotia.Artikel.Buegel In alleBuegel
                 ' These three article numbers are never returned, even if they would match a rule
                 ' below.
-                If Buegel.Nummer = getText(409536) Then
+                If Buegel.Nummer = Sprache.getText(409536) Then
                     Continue For
                 End If
-                If Buegel.Nummer = getText(409550) Then
+                If Buegel.Nummer = Sprache.getText(409550) Then
                     Continue For
                 End If
-                If Buegel.Nummer = getText(409564) Then
+                If Buegel.Nummer = Sprache.getText(409564) Then
                     Continue For
                 End If
 
                 ' The rules are checked in order for each entry, and the first match returns a
                 ' clone so callers cannot change the cached database entry.
-                If istAktuellerGarlerenBuegel(Buegel) AndAlso getText(130616) = CStr(p_Garleren) AndAlso
+                If istAktuellerGarlerenBuegel(Buegel) AndAlso Sprache.getText(130616) = CStr(p_Garleren) AndAlso
                    Buegel.Bezeichnung = CStr(p_Garleren) AndAlso p_Variante = BuegelVariante.niedrig AndAlso
                    Buegel.Variante = p_Variante Then
                     Return DirectCast(Buegel.Clone(), Welvotia.Artikel.Buegel)
                 End If
 
                 ' A normal bracket must have the BLANK surface whatever p_Oberflache is, and the
-                ' two designations getText(130608) and getText(130616) count as the same.
+                ' two designations Sprache.getText(130608) and Sprache.getText(130616) count as the same.
                 If istAktuellerGarlerenBuegel(Buegel) AndAlso p_Variante = BuegelVariante.normal AndAlso
                    (Buegel.Bezeichnung = CStr(p_Garleren) OrElse
-                    (Buegel.Bezeichnung = getText(130608) AndAlso CStr(p_Garleren) = getText(130616)) OrElse
-                    (Buegel.Bezeichnung = getText(130616) AndAlso CStr(p_Garleren) = getText(130608))) AndAlso
+                    (Buegel.Bezeichnung = Sprache.getText(130608) AndAlso CStr(p_Garleren) = Sprache.getText(130616)) OrElse
+                    (Buegel.Bezeichnung = Sprache.getText(130616) AndAlso CStr(p_Garleren) = Sprache.getText(130608))) AndAlso
                    Buegel.Oberflaeche.Equals(Welvotia.Typ.GarlerenOberflaeche.BLANK) AndAlso
                    Buegel.Variante = p_Variante Then
                     Return DirectCast(Buegel.Clone(), Welvotia.Artikel.Buegel)
                 End If
 
-                ' For the getText(218212) designation, an exact designation and variant match is
+                ' For the Sprache.getText(218212) designation, an exact designation and variant match is
                 ' enough for all three variants, with no surface check.
-                If istAktuellerGarlerenBuegel(Buegel) AndAlso getText(218212) = CStr(p_Garleren) AndAlso
+                If istAktuellerGarlerenBuegel(Buegel) AndAlso Sprache.getText(218212) = CStr(p_Garleren) AndAlso
                    Buegel.Bezeichnung = CStr(p_Garleren) AndAlso
                    (p_Variante = BuegelVariante.normal OrElse p_Variante = BuegelVariante.flachbuegel OrElse
                     p_Variante = BuegelVariante.niedrig) AndAlso
@@ -58,8 +58,8 @@ Partial Module ModDatenbankGarleRen
                 ' must equal p_Oberflache.
                 If istAktuellerGarlerenBuegel(Buegel) AndAlso p_Variante = BuegelVariante.flachbuegel AndAlso
                    (Buegel.Bezeichnung = CStr(p_Garleren) OrElse
-                    (Buegel.Bezeichnung = getText(130608) AndAlso CStr(p_Garleren) = getText(130616)) OrElse
-                    (Buegel.Bezeichnung = getText(130616) AndAlso CStr(p_Garleren) = getText(130608))) AndAlso
+                    (Buegel.Bezeichnung = Sprache.getText(130608) AndAlso CStr(p_Garleren) = Sprache.getText(130616)) OrElse
+                    (Buegel.Bezeichnung = Sprache.getText(130616) AndAlso CStr(p_Garleren) = Sprache.getText(130608))) AndAlso
                    Buegel.Oberflaeche.Equals(p_Oberflache) AndAlso
                    Buegel.Variante = p_Variante Then
                     Return DirectCast(Buegel.Clone(), Welvotia.Artikel.Buegel)
@@ -76,20 +76,20 @@ Partial Module ModDatenbankGarleRen
         ' This builds a default bracket when no entry matched or the list is empty. If the cast of
         ' p_Oberflache fails, the error is logged and Nothing is returned.
         Try
-            Dim Beschreibung As String = CStr(Uebersetzen(getText(36176)))
-            Dim name As String = getText(409578)
+            Dim Beschreibung As String = CStr(Uebersetzen(Sprache.getText(36176)))
+            Dim name As String = Sprache.getText(409578)
             ' For a variant other than these three, the placeholder stays in the description and
             ' the name gets no suffix.
             Select Case p_Variante
                 Case BuegelVariante.normal
-                    Beschreibung = Replace(Beschreibung, getText(1120), CStr(Uebersetzen(getText(36192))))
-                    name = name & getText(409596)
+                    Beschreibung = Replace(Beschreibung, Sprache.getText(1120), CStr(Uebersetzen(Sprache.getText(36192))))
+                    name = name & Sprache.getText(409596)
                 Case BuegelVariante.flachbuegel
-                    Beschreibung = Replace(Beschreibung, getText(1120), CStr(Uebersetzen(getText(36260))))
-                    name = name & getText(409602)
+                    Beschreibung = Replace(Beschreibung, Sprache.getText(1120), CStr(Uebersetzen(Sprache.getText(36260))))
+                    name = name & Sprache.getText(409602)
                 Case BuegelVariante.niedrig
-                    Beschreibung = Replace(Beschreibung, getText(1120), CStr(Uebersetzen(getText(36226))))
-                    name = name & getText(142478)
+                    Beschreibung = Replace(Beschreibung, Sprache.getText(1120), CStr(Uebersetzen(Sprache.getText(36226))))
+                    name = name & Sprache.getText(142478)
             End Select
             ' The same translated text fills all six text slots.
             Dim artikel_Text As New ArtikelText(Beschreibung, Beschreibung, Beschreibung, Beschreibung, Beschreibung, Beschreibung)
@@ -100,7 +100,7 @@ Partial Module ModDatenbankGarleRen
                                                            DirectCast(p_Oberflache, Welvotia.Typ.GarlerenOberflaeche), p_Variante)
             Return standard_Buegel
         Catch ex As Exception
-            addFehlerLog(getText(409350))
+            addFehlerLog(Sprache.getText(409350))
         End Try
         Return Nothing
     End Function
@@ -176,10 +176,10 @@ Partial Module ModDatenbankGarleRen
     Public Function getGarleRenModul(p_MelvaTo_PV_Modul_Nummer As Object) As GarleRenModul
         Dim garleRen_Modul As GarleRenModul = Nothing
         Dim mod_Key As String = String.Empty
-        If CStr(p_MelvaTo_PV_Modul_Nummer).IndexOf(getText(409608)) <> -1 Then
+        If CStr(p_MelvaTo_PV_Modul_Nummer).IndexOf(Sprache.getText(409608)) <> -1 Then
             mod_Key = CType(p_MelvaTo_PV_Modul_Nummer, String)
         Else
-            mod_Key = Replace(CStr(p_MelvaTo_PV_Modul_Nummer), getText(409622), String.Empty)
+            mod_Key = Replace(CStr(p_MelvaTo_PV_Modul_Nummer), Sprache.getText(409622), String.Empty)
         End If
         ' Returns Nothing when the number has no entry in the mapping.
         If GarleRen_PVscout_Zuordnung.ContainsKey(CType(p_MelvaTo_PV_Modul_Nummer, String)) Then
@@ -209,7 +209,7 @@ Partial Module ModDatenbankGarleRen
 
         'STANDARDDATEINAME
 
-        _OpenFileDialog.DefaultExt = getText(409630)
+        _OpenFileDialog.DefaultExt = Sprache.getText(409630)
 
         Try
 

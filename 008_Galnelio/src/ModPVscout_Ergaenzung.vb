@@ -1,6 +1,6 @@
 ' Module members that only the modrest parts of ModPVscout ask for: the licence and feature checks and
 ' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing,
-' the live maker IDs of the article catalogues (ModDatenbank*).
+' the live maker IDs of the article catalogues (ModDatenbank*), the main window and project accessors.
 Partial Public Module ModPVscout
 
     ''' <summary>
@@ -101,5 +101,29 @@ Partial Public Module ModPVscout
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' The main window (g_dlgMain) and the open project (g_projekt) under the names the module's
+    ''' parts read them by.
+    ''' </summary>
+    Friend Function getFrmMain() As FrmMain
+        Return g_dlgMain
+    End Function
+
+    Private Function getDlgMainWithinModule() As FrmMain
+        Return g_dlgMain
+    End Function
+
+    Private Function getProjekt() As Projekt
+        Return g_projekt
+    End Function
+
+    ''' <summary>
+    ''' The hidden texts of the module database export (modPVscout.59). It decodes nothing: the number
+    ''' is returned as text.
+    ''' </summary>
+    Private Function dictSprache(ByVal p_Nummer As Integer) As String
+        Return CStr(p_Nummer)
+    End Function
 
 End Module
