@@ -57,7 +57,7 @@ Partial Module GestellsystemFunktionen
 
                 ' Jeweils pruefen, ob das Modul in der Vertikalen Auflage hat, Schiene geht rueber, dann verlaengere Schiene
                 ' Zuerst: links
-                If ueberpruefeneModulreihe(0).hatLinkenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.LINKS Then
+                If ueberpruefeneModulreihe(0).hatLinkenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.LINKS Then
                     ' Each row list is created together with its first module, so index 0 always
                     ' exists. Only that first module's neighbour flag and position decide for the
                     ' whole row.
@@ -110,7 +110,7 @@ Partial Module GestellsystemFunktionen
                 End If
 
                 ' Zuletzt rechts
-                If ueberpruefeneModulreihe(0).hatRechtenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.RECHTS Then
+                If ueberpruefeneModulreihe(0).hatRechtenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.RECHTS Then
                     ' The lookup point is the row's right edge minus the rail width converted from
                     ' metres, so a width of 0.04 m subtracts 4 cm.
                     Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Right_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
@@ -147,7 +147,7 @@ Partial Module GestellsystemFunktionen
             Else
                 ' Jeweils pruefen, ob das Modul in der Horizontalen Auflage hat, Schiene geht rueber, dann verlaengere Schiene
                 ' Zuerst: oben
-                If ueberpruefeneModulreihe(0).hatOberenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.OBEN Then
+                If ueberpruefeneModulreihe(0).hatOberenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.OBEN Then
                     Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If DKAufSchienenhoehe Is Nothing = False Then
                         For Each modul As PVModul In ueberpruefeneModulreihe
@@ -184,7 +184,7 @@ Partial Module GestellsystemFunktionen
                 End If
 
                 ' Zuletzt: unten
-                If ueberpruefeneModulreihe(0).hatUnterenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.UNTEN Then
+                If ueberpruefeneModulreihe(0).hatUnterenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.UNTEN Then
 
                     ' As on the right side, the rail width in centimetres is subtracted from the
                     ' row's bottom edge before the lookup.

@@ -65,7 +65,7 @@ Partial Friend Module GestellsystemFunktionen
             If EinlegesSchienen(0).istHorizontal AndAlso DachKonstruktionenAusrichtungVertikal Then
                 ' Only the first module of the group, in the order of p_ListeModule, decides
                 ' whether the whole group is lengthened.
-                If Reihe(0).hatLinkenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.LINKS Then
+                If Reihe(0).hatLinkenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.LINKS Then
 
                     ' The left and top lookups use the module edge directly with True. The right
                     ' and bottom lookups use the opposite edge reduced by the rail width with
@@ -103,7 +103,7 @@ Partial Friend Module GestellsystemFunktionen
                     End If
 
                 End If
-                If Reihe(0).hatRechtenNachbar = False AndAlso CType(p_Richtung, Base) = Richtung.RECHTS Then
+                If Reihe(0).hatRechtenNachbar = False AndAlso CType(p_Richtung, Richtung) = Richtung.RECHTS Then
 
                     ' Schienenbreite_m is in metres and is multiplied by 100 to match the cm
                     ' coordinates. Example: 0.04 m shifts the lookup point 4 cm left of the right
@@ -137,7 +137,7 @@ Partial Friend Module GestellsystemFunktionen
 
                 ' No neighbour check in this case: every group is handled when the direction is
                 ' OBEN or UNTEN.
-                If CType(p_Richtung, Base) = Richtung.OBEN Then
+                If CType(p_Richtung, Richtung) = Richtung.OBEN Then
                     Dim obereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If (obereDK IsNot Nothing) Then
 
@@ -163,7 +163,7 @@ Partial Friend Module GestellsystemFunktionen
                     End If
 
                 End If
-                If CType(p_Richtung, Base) = Richtung.UNTEN Then
+                If CType(p_Richtung, Richtung) = Richtung.UNTEN Then
                     Dim untereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If untereDK IsNot Nothing Then
                         For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In Reihe
@@ -183,7 +183,7 @@ Partial Friend Module GestellsystemFunktionen
             ElseIf EinlegesSchienen(0).IstVertikal AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 ' Unlike the horizontal-rail case above, this case skips groups whose first module
                 ' has a neighbour above.
-                If Not Reihe(0).hatOberenNachbar AndAlso CType(p_Richtung, Base) = Richtung.OBEN Then
+                If Not Reihe(0).hatOberenNachbar AndAlso CType(p_Richtung, Richtung) = Richtung.OBEN Then
 
                     Dim obereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If (obereDK IsNot Nothing) Then
@@ -207,7 +207,7 @@ Partial Friend Module GestellsystemFunktionen
                     End If
 
                 End If
-                If Not Reihe(0).hatUnterenNachbar AndAlso CType(p_Richtung, Base) = Richtung.UNTEN Then
+                If Not Reihe(0).hatUnterenNachbar AndAlso CType(p_Richtung, Richtung) = Richtung.UNTEN Then
 
                     Dim untereDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Bottom_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If untereDK IsNot Nothing Then
@@ -235,7 +235,7 @@ Partial Friend Module GestellsystemFunktionen
                 End If
             ElseIf EinlegesSchienen(0).IstVertikal Then
                 If DachKonstruktionenAusrichtungVertikal = True Then
-                    If CType(p_Richtung, Base) = Richtung.LINKS Then
+                    If CType(p_Richtung, Richtung) = Richtung.LINKS Then
 
                         Dim linkeDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                         If linkeDK IsNot Nothing Then
@@ -258,7 +258,7 @@ Partial Friend Module GestellsystemFunktionen
 
                         End If
                     End If
-                    If CType(p_Richtung, Base) = Richtung.RECHTS Then
+                    If CType(p_Richtung, Richtung) = Richtung.RECHTS Then
 
                         Dim rechteDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = GetDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, Reihe(0).Right_cm - Schienenbreite_m * 100, False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                         If rechteDK IsNot Nothing Then

@@ -46,7 +46,7 @@ Partial Public Module ModPVscout
             ' The match is exact and case-sensitive on the whole article number. A number that
             ' shares only the series prefix, or differs in letter case or one digit group, returns
             ' False.
-            Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+            Return Liste.Contains(p_Wechselrichter.Artikelnummer)
         End If
     End Function
 
@@ -70,7 +70,7 @@ Partial Public Module ModPVscout
 		If p_Wechselrichter Is Nothing Then
 			Return False
 		Else
-			Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+			Return Liste.Contains(p_Wechselrichter.Artikelnummer)
 		End If
 	End Function
 
@@ -113,7 +113,7 @@ Partial Public Module ModPVscout
 		If p_Wechselrichter Is Nothing Then
 			Return False
 		Else
-			Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+			Return Liste.Contains(p_Wechselrichter.Artikelnummer)
 		End If
 	End Function
 
@@ -151,7 +151,7 @@ Partial Public Module ModPVscout
 		If p_Wechselrichter Is Nothing Then
 			Return False
 		Else
-			Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+			Return Liste.Contains(p_Wechselrichter.Artikelnummer)
 		End If
 	End Function
 
@@ -177,7 +177,7 @@ Partial Public Module ModPVscout
 		If p_Wechselrichter Is Nothing Then
 			Return False
 		Else
-			Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+			Return Liste.Contains(p_Wechselrichter.Artikelnummer)
 		End If
 	End Function
 
@@ -193,7 +193,7 @@ Partial Public Module ModPVscout
 		If p_Wechselrichter Is Nothing Then
 			Return False
 		Else
-			Return Liste.Contains(p_Wechselrichter.Eigenschaft("Artikelnummer"))
+			Return Liste.Contains(p_Wechselrichter.Artikelnummer)
 		End If
 	End Function
 

@@ -34,9 +34,8 @@ Partial Public Module ModPVscout
         l_FreigabeListe.Add(GetString(315856))
 
         ' Contains uses ordinary String equality, so a match needs the exact same text, including
-        ' case and any spaces. The inverter is converted to String implicitly here, which works
-        ' only because Option Strict is Off.
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        ' case and any spaces. The inverter's article number is compared.
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     ''' <summary>
@@ -61,7 +60,7 @@ Partial Public Module ModPVscout
         l_FreigabeListe.Add(GetString(316234))
         l_FreigabeListe.Add(GetString(316264))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     ''' <summary>
@@ -76,7 +75,7 @@ Partial Public Module ModPVscout
         l_FreigabeListe.Add(GetString(316358))
         l_FreigabeListe.Add(GetString(316390))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     Public Function IstKACOXPHVTLWechselrichter(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
@@ -89,7 +88,7 @@ Partial Public Module ModPVscout
         l_FreigabeListe.Add(GetString(316518))
         l_FreigabeListe.Add(GetString(316550))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     ''' <summary>
@@ -101,7 +100,7 @@ Partial Public Module ModPVscout
         Dim l_FreigabeListe As New List(Of String)
         l_FreigabeListe.Add(GetString(316582))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     ''' <summary>
@@ -169,7 +168,7 @@ Partial Public Module ModPVscout
         l_FreigabeListe.Add(GetString(318308))
         l_FreigabeListe.Add(GetString(318340))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
     ''' <summary>
@@ -182,7 +181,7 @@ Partial Public Module ModPVscout
         Dim l_FreigabeListe As New List(Of String)
         l_FreigabeListe.Add(GetString(318372))
 
-        Return l_FreigabeListe.Contains(p_Wechselrichter)
+        Return l_FreigabeListe.Contains(p_Wechselrichter.Artikelnummer)
     End Function
 
 End Module

@@ -253,7 +253,7 @@ Partial Public Module ModPVscout
         Return p_dco
     End Function
 
-    Public Function ConvertWechselrichterToArtikel(p_wr As Wechselrichter) As Galnelio.Artikel.Artikel
+    Public Function ConvertWechselrichterToArtikel(p_wr As PVscout.Artikel.Wechselrichter) As Galnelio.Artikel.Artikel
         Return p_wr
     End Function
 

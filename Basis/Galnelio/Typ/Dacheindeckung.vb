@@ -17,6 +17,13 @@ Namespace Galnelio.Typ
         Public Shared KIESSCHUETTUNG As Dacheindeckung
         Public Shared FOLIE As Dacheindeckung
         Public Shared NICHTBERUECKSICHTIGT As Dacheindeckung
+        Public Shared BITUMEN As Dacheindeckung
+        Public Shared BITUMENBAHN As Dacheindeckung
+        Public Shared TEGALIT As Dacheindeckung
+        Public Shared PORTOGHESE As Dacheindeckung
+        Public Shared MARSIGLIESE As Dacheindeckung
+        Public Shared UNBEKANNT As Dacheindeckung
+        Public Shared KEINE As Dacheindeckung
 
         Public Sub New()
             MyBase.New()
@@ -38,6 +45,13 @@ Namespace Galnelio.Typ
             KIESSCHUETTUNG = New Dacheindeckung("Dacheindeckung_Kiesschuettung")
             FOLIE = New Dacheindeckung("Dacheindeckung_Folie")
             NICHTBERUECKSICHTIGT = New Dacheindeckung("Dacheindeckung_Nichtberuecksichtigt")
+            BITUMEN = New Dacheindeckung("Dacheindeckung_Bitumen")
+            BITUMENBAHN = New Dacheindeckung("Dacheindeckung_Bitumenbahn")
+            TEGALIT = New Dacheindeckung("Dacheindeckung_Tegalit")
+            PORTOGHESE = New Dacheindeckung("Dacheindeckung_Portoghese")
+            MARSIGLIESE = New Dacheindeckung("Dacheindeckung_Marsigliese")
+            UNBEKANNT = New Dacheindeckung("Dacheindeckung_Unbekannt")
+            KEINE = New Dacheindeckung("Dacheindeckung_Keine")
         End Sub
 
         ''' <summary>
