@@ -95,8 +95,8 @@ Partial Public Module ModPVscout
                     ' warning is removed.
                     Dim sedcopt As DCOptimizer = DirectCast(DatabaseAktualisieren.getInstance().getArtikelByModel(Typ.DCOptimizerModel.SOLAREDGE_P_3TH), DCOptimizer)
                     If sedcopt IsNot Nothing Then
-                        For Each kombi As Kombination.Data In m_neueKombis.getKombinationen
-                            For Each tmpVerschaltung As Verschaltung In kombi.getVerschaltungen(False)
+                        For Each kombi As Galnelio.Auslegung.Kombination.Data In m_neueKombis.getKombinationen
+                            For Each tmpVerschaltung As Galnelio.Auslegung.Verschaltung In kombi.getVerschaltungen(False)
                                 ' A connection with no optimizer assignment, or an assignment
                                 ' without an optimizer, marks the optimizer as discarded. One such
                                 ' connection in any combination is enough.
@@ -227,8 +227,8 @@ Partial Public Module ModPVscout
         ' Requires at least one connection per combination, because index 0 is read directly. Only
         ' the first connection decides whether optimizer data is gathered. The loops then read the
         ' optimizer of every connection.
-        If DirectCast(x, Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing AndAlso DirectCast(y, Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing Then
-            For Each tmpVerschaltung As Verschaltung In DirectCast(x, Kombination.Data).getVerschaltungen(False)
+        If DirectCast(x, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing AndAlso DirectCast(y, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing Then
+            For Each tmpVerschaltung As Galnelio.Auslegung.Verschaltung In DirectCast(x, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
                 preisOptimizerX += tmpVerschaltung.getOptimizerBelegung().getDCOptimizer().getPreis()
                 anzahlOptimizerX += tmpVerschaltung.getOptimizerBelegung().getAnzahl()
                 maxAuslastungX = Math.Max(maxAuslastungX, tmpVerschaltung.getAuslastung())
@@ -238,7 +238,7 @@ Partial Public Module ModPVscout
                 End If
             Next
 
-            For Each tmpVerschaltung As Verschaltung In DirectCast(y, Kombination.Data).getVerschaltungen(False)
+            For Each tmpVerschaltung As Galnelio.Auslegung.Verschaltung In DirectCast(y, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
                 preisOptimizerY += tmpVerschaltung.getOptimizerBelegung().getDCOptimizer().getPreis()
                 anzahlOptimizerY += tmpVerschaltung.getOptimizerBelegung().getAnzahl()
                 maxAuslastungY = Math.Max(maxAuslastungY, tmpVerschaltung.getAuslastung())
@@ -259,7 +259,7 @@ Partial Public Module ModPVscout
 
             ' Optimizer tie breakers only apply when both combinations carry optimizers. Otherwise
             ' only the yield decides.
-            If DirectCast(x, Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing AndAlso DirectCast(y, Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing Then
+            If DirectCast(x, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing AndAlso DirectCast(y, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getOptimizerBelegung() IsNot Nothing Then
                 If anzahlOptimizerX > anzahlOptimizerY Then
                     Return 1
                 End If
@@ -293,10 +293,10 @@ Partial Public Module ModPVscout
 
             ' Yield is computed against the roof of the first connection. The smaller yield
             ' returns 1, so higher yield sorts first.
-            If getJahresertrag(x, True, True, DirectCast(x, Kombination.Data).getVerschaltungen(False)(0).getDach()) < getJahresertrag(y, True, True, DirectCast(y, Kombination.Data).getVerschaltungen(False)(0).getDach()) Then
+            If getJahresertrag(x, True, True, DirectCast(x, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getDach()) < getJahresertrag(y, True, True, DirectCast(y, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getDach()) Then
                 Return 1
             End If
-            If getJahresertrag(x, True, True, DirectCast(x, Kombination.Data).getVerschaltungen(False)(0).getDach()) > getJahresertrag(y, True, True, DirectCast(y, Kombination.Data).getVerschaltungen(False)(0).getDach()) Then
+            If getJahresertrag(x, True, True, DirectCast(x, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getDach()) > getJahresertrag(y, True, True, DirectCast(y, Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)(0).getDach()) Then
                 Return -1
             End If
         End If

@@ -71,7 +71,7 @@ Partial Public Module ModPVscout
             ' If at least one inverter supports the battery, only those circuits get it.
             If _KombinierbarerPvSpeicherGefunden = True Then
 
-                For Each _Verschaltung As verschaltung In kombination.getVerschaltungen(False)
+                For Each _Verschaltung As Galnelio.Auslegung.verschaltung In kombination.getVerschaltungen(False)
 
                     ' A circuit counts as battery-capable when its inverter lists any combinable
                     ' storage at all. Whether the chosen article is in that list is not checked.
@@ -93,7 +93,7 @@ Partial Public Module ModPVscout
 
                 ' If no inverter supports the battery, every circuit still gets it rather than
                 ' none.
-                For Each _Verschaltung As verschaltung In kombination.getVerschaltungen(False)
+                For Each _Verschaltung As Galnelio.Auslegung.verschaltung In kombination.getVerschaltungen(False)
 
                     _Verschaltung.PvSpeicherArtikelnummer = kombination.PvSpeicher.Artikelnummer
 
@@ -103,7 +103,7 @@ Partial Public Module ModPVscout
 
         Else
 
-            For Each _Verschaltung As verschaltung In kombination.getVerschaltungen(False)
+            For Each _Verschaltung As Galnelio.Auslegung.verschaltung In kombination.getVerschaltungen(False)
 
                 _Verschaltung.PvSpeicherArtikelnummer = String.Empty
 

@@ -163,7 +163,7 @@ Partial Public Module ModPVscout
                                         End If
 
                                         'die PVSpeicher Simulationen muss in den Kombinationen stattfinden.
-                                        For Each KombiData_item As Kombination.Data In m_neueKombis.getKombinationen
+                                        For Each KombiData_item As Galnelio.Auslegung.Kombination.Data In m_neueKombis.getKombinationen
 
                                             Dim neuerSpeicher As IPvSpeicher
                                             Dim speicherliste As List(Of IPvSpeicher) = New List(Of IPvSpeicher)
@@ -200,11 +200,11 @@ Partial Public Module ModPVscout
 
                                                     'Aufruf der Simulation der Kombination mit dem gegebenen Speicher
                                                     If speicherliste.Count <> 0 Then
-                                                        Dim tmpKombiList As List(Of Kombination.Data) = GetGewaehlteKombinationMitPVSpeicher(ElectricLoadProfilLastprofil, speicherliste, infoPhotovoltaikErtrag, KombiData_item.getKopie(), einstrahlungsHaeufigkeiten_sqr_max, temperatrurarray, listeDaecher, istSatellitenberechnung, satellitenIndex, toleranzAkkuLeistungBei_SSG, maxIOIterationenMultiplikator, True)
+                                                        Dim tmpKombiList As List(Of Galnelio.Auslegung.Kombination.Data) = GetGewaehlteKombinationMitPVSpeicher(ElectricLoadProfilLastprofil, speicherliste, infoPhotovoltaikErtrag, KombiData_item.getKopie(), einstrahlungsHaeufigkeiten_sqr_max, temperatrurarray, listeDaecher, istSatellitenberechnung, satellitenIndex, toleranzAkkuLeistungBei_SSG, maxIOIterationenMultiplikator, True)
                                                         If Not tmpKombiList Is Nothing AndAlso tmpKombiList.Count > 0 Then
 
                                                             'das Resultat wird übergeben
-                                                            For Each kombi As Kombination.Data In tmpKombiList
+                                                            For Each kombi As Galnelio.Auslegung.Kombination.Data In tmpKombiList
                                                                 m_kombinationDataList.add_check_Kombination(kombi, False)
                                                             Next
 
@@ -213,10 +213,10 @@ Partial Public Module ModPVscout
 
                                                 End If
                                             Else
-                                                Dim tmpKombiList As List(Of Kombination.Data) = GetGewaehlteKombinationMitPVSpeicher(ElectricLoadProfilLastprofil, speicherliste, infoPhotovoltaikErtrag, KombiData_item.getKopie(), einstrahlungsHaeufigkeiten_sqr_max, temperatrurarray, listeDaecher, istSatellitenberechnung, satellitenIndex, toleranzAkkuLeistungBei_SSG, maxIOIterationenMultiplikator, True)
+                                                Dim tmpKombiList As List(Of Galnelio.Auslegung.Kombination.Data) = GetGewaehlteKombinationMitPVSpeicher(ElectricLoadProfilLastprofil, speicherliste, infoPhotovoltaikErtrag, KombiData_item.getKopie(), einstrahlungsHaeufigkeiten_sqr_max, temperatrurarray, listeDaecher, istSatellitenberechnung, satellitenIndex, toleranzAkkuLeistungBei_SSG, maxIOIterationenMultiplikator, True)
                                                 If Not tmpKombiList Is Nothing AndAlso tmpKombiList.Count > 0 Then
                                                     'das Resultat wird übergeben
-                                                    For Each kombi As Kombination.Data In tmpKombiList
+                                                    For Each kombi As Galnelio.Auslegung.Kombination.Data In tmpKombiList
                                                         m_kombinationDataList.add_check_Kombination(kombi, False)
                                                     Next
                                                 End If
@@ -244,7 +244,7 @@ Partial Public Module ModPVscout
 
             If Not m_neueKombis Is Nothing Then
                 Dim m_NeueKombinationen As DataList = New DataList
-                For Each kombi_Pos As Kombination.Data In m_neueKombis.getKombinationen
+                For Each kombi_Pos As Galnelio.Auslegung.Kombination.Data In m_neueKombis.getKombinationen
                     Dim kombiSpeicher = 0
                     For Each wr As Auslegung.Verschaltung In kombi_Pos.getVerschaltungen(False)
                         If wr.Wechselrichter.IstHybrid Then
@@ -286,7 +286,7 @@ Partial Public Module ModPVscout
                         ' curve.
                         g_projekt.DataList_withOption = New DataList
 
-                        For Each kombi As Kombination.Data In m_neueKombis.getKombinationen
+                        For Each kombi As Galnelio.Auslegung.Kombination.Data In m_neueKombis.getKombinationen
                             Dim wr_mit_Speicher As Boolean
                             wr_mit_Speicher = False
                             For Each vw As Auslegung.Verschaltung In kombi.getVerschaltungen(False)
@@ -365,7 +365,7 @@ Partial Public Module ModPVscout
 
                     ' If no optimizer article is found, no Verschaltung is changed.
                     If Not optimierer Is Nothing Then
-                        For Each kombi As Kombination.Data In m_neueKombis.getKombinationen
+                        For Each kombi As Galnelio.Auslegung.Kombination.Data In m_neueKombis.getKombinationen
                             For Each verschaltungItem As Auslegung.Verschaltung In kombi.getVerschaltungen(False)
                                 ' Every Verschaltung gets a new optimizer stage with one optimizer
                                 ' per module of the string, so ModuleProString equals

@@ -18,7 +18,7 @@ Public Partial Module ModPVscout
     Dim kabelStreckenListe As List(Of Strecke)
     Dim kabelStrecke As PVscout.Artikel.KabelStrecke
     Dim gewaehltestrecke As Strecke
-    Dim aktuelleKombination As Kombination.Data
+    Dim aktuelleKombination As Galnelio.Auslegung.Kombination.Data
     Dim i As Integer
     Dim GesamtIndex As Integer
     Dim streckenArray As Galnelio.[Interface].Elektrik.IStrecke()

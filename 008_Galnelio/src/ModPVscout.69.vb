@@ -28,7 +28,7 @@ Public Partial Module ModPVscout
 
 #Region "Status von Grenzwertüberprüften Werten"
 
-    Public Function getLVStatus(ByVal p_Verschaltung As Verschaltung, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
+    Public Function getLVStatus(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
         Dim verhaeltnis As Decimal = Nothing
         Dim zulaessig As Boolean = False
 
@@ -59,7 +59,7 @@ Public Partial Module ModPVscout
 
     End Function
 
-    Public Function getMppStromStatus(ByVal p_Verschaltung As Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
+    Public Function getMppStromStatus(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
         Dim ampereMpp As Decimal = Nothing
         Dim zulaessig As Boolean = False
 
@@ -95,7 +95,7 @@ Public Partial Module ModPVscout
 
     End Function
 
-    Public Function getLeerlaufMitStatus(ByVal p_Verschaltung As Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
+    Public Function getLeerlaufMitStatus(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
         Dim Leerlaufspannung As Decimal = Nothing
         Dim zulaessig As Boolean = False
 
@@ -128,7 +128,7 @@ Public Partial Module ModPVscout
 
     End Function
 
-    Public Function getMppSpannungMitStatus_Fehler(ByVal p_Verschaltung As Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
+    Public Function getMppSpannungMitStatus_Fehler(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
         Dim MPPVoltageTemp As Decimal = Nothing
         Dim zulaessig As Boolean = False
 
@@ -204,7 +204,7 @@ Public Partial Module ModPVscout
 
     End Function
 
-    Public Function getMppSpannungMitStatus(ByVal p_Verschaltung As Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
+    Public Function getMppSpannungMitStatus(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_MPPIndex As Integer, ByVal p_Temperatur As Decimal, ByRef pGrenze As Decimal) As Tuple(Of Decimal, Boolean)
         Dim MPPVoltageTemp As Decimal = Nothing
         Dim zulaessig As Boolean = False
 
