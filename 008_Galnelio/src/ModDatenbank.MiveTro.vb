@@ -82,11 +82,11 @@ Module ModDatenbankMiveTro
             ' Availability and prices are applied only when PreiseUndVerfügbarkeitAktiv is on.
             ' SetzeLive_HerstellerID runs on every load, after those two steps.
             If PreiseUndVerfügbarkeitAktiv() Then
-                ModWelroNo.SetzteVerfuegbarkeit(Database_MiveTroSchrauben, True)
-                ModWelroNo.SetNeuePreiseAusDb(Database_MiveTroSchrauben, True)
+                ModPVscout.SetzteVerfuegbarkeit(Database_MiveTroSchrauben, True)
+                ModPVscout.SetNeuePreiseAusDb(Database_MiveTroSchrauben, True)
             End If
 
-            ModWelroNo.SetzeLive_HerstellerID(Of MiveTro.Artikel.Schraube)(Database_MiveTroSchrauben)
+            ModPVscout.SetzeLive_HerstellerID(Of MiveTro.Artikel.Schraube)(Database_MiveTroSchrauben)
 
         End If
 
@@ -172,11 +172,11 @@ Module ModDatenbankMiveTro
                  Galnelio.Helper.XML.enumSerialisationType.BINARY, True)
 
             If PreiseUndVerfügbarkeitAktiv() Then
-                ModWelroNo.SetzteVerfuegbarkeit(Database_MiveTroSchienen, True)
-                ModWelroNo.SetNeuePreiseAusDb(Database_MiveTroSchienen, True)
+                ModPVscout.SetzteVerfuegbarkeit(Database_MiveTroSchienen, True)
+                ModPVscout.SetNeuePreiseAusDb(Database_MiveTroSchienen, True)
             End If
 
-            ModWelroNo.SetzeLive_HerstellerID(Of MiveTro.Artikel.Schiene)(Database_MiveTroSchienen)
+            ModPVscout.SetzeLive_HerstellerID(Of MiveTro.Artikel.Schiene)(Database_MiveTroSchienen)
 
         End If
 
@@ -368,11 +368,11 @@ Module ModDatenbankMiveTro
                  Galnelio.Helper.XML.enumSerialisationType.BINARY, True)
 
             If PreiseUndVerfügbarkeitAktiv() Then
-                ModWelroNo.SetzteVerfuegbarkeit(Database_MiveTroHaken, True)
-                ModWelroNo.SetNeuePreiseAusDb(Database_MiveTroHaken, True)
+                ModPVscout.SetzteVerfuegbarkeit(Database_MiveTroHaken, True)
+                ModPVscout.SetNeuePreiseAusDb(Database_MiveTroHaken, True)
             End If
 
-            ModWelroNo.SetzeLive_HerstellerID(Of MiveTro.Artikel.Haken)(Database_MiveTroHaken)
+            ModPVscout.SetzeLive_HerstellerID(Of MiveTro.Artikel.Haken)(Database_MiveTroHaken)
 
         End If
 
@@ -439,11 +439,11 @@ Module ModDatenbankMiveTro
                  Galnelio.Helper.XML.enumSerialisationType.BINARY, True)
 
             If PreiseUndVerfügbarkeitAktiv() Then
-                ModWelroNo.SetzteVerfuegbarkeit(Database_MiveTroUnterkonstruktion, True)
-                ModWelroNo.SetNeuePreiseAusDb(Database_MiveTroUnterkonstruktion, True)
+                ModPVscout.SetzteVerfuegbarkeit(Database_MiveTroUnterkonstruktion, True)
+                ModPVscout.SetNeuePreiseAusDb(Database_MiveTroUnterkonstruktion, True)
             End If
 
-            ModWelroNo.SetzeLive_HerstellerID(Of MiveTro.Artikel.Unterkonstruktion)(Database_MiveTroUnterkonstruktion)
+            ModPVscout.SetzeLive_HerstellerID(Of MiveTro.Artikel.Unterkonstruktion)(Database_MiveTroUnterkonstruktion)
 
         End If
 
@@ -478,11 +478,11 @@ Module ModDatenbankMiveTro
                  Galnelio.Helper.XML.enumSerialisationType.BINARY, True)
 
             If PreiseUndVerfügbarkeitAktiv() Then
-                ModWelroNo.SetzteVerfuegbarkeit(Database_MiveTroKlemmen, True)
-                ModWelroNo.SetNeuePreiseAusDb(Database_MiveTroKlemmen, True)
+                ModPVscout.SetzteVerfuegbarkeit(Database_MiveTroKlemmen, True)
+                ModPVscout.SetNeuePreiseAusDb(Database_MiveTroKlemmen, True)
             End If
 
-            ModWelroNo.SetzeLive_HerstellerID(Of MiveTro.Artikel.Klemme)(Database_MiveTroKlemmen)
+            ModPVscout.SetzeLive_HerstellerID(Of MiveTro.Artikel.Klemme)(Database_MiveTroKlemmen)
 
         End If
 

@@ -99,8 +99,8 @@ Partial Module ModDatenbankGarleRen
 
 #Region "GarleRen Module und PVs"
 
-    Public Function get_GarleRen_PVscout_Module(ByVal p_Database_PVModul As List(Of PVModul)) As List(Of PVModul)
-        Dim modulzuordnung As New List(Of PVModul)
+    Public Function get_GarleRen_PVscout_Module(ByVal p_Database_PVModul As List(Of Galnelio.Artikel.PVModul)) As List(Of Galnelio.Artikel.PVModul)
+        Dim modulzuordnung As New List(Of Galnelio.Artikel.PVModul)
 
         Return modulzuordnung
     End Function
@@ -167,9 +167,9 @@ Partial Module ModDatenbankGarleRen
         Return garleren_zuordnung
     End Function
 
-    Private Function get_PV_Modul_aus_GarleRen_Modul(ByVal pvm, ByVal garleren_Modul) As PVModul
+    Private Function get_PV_Modul_aus_GarleRen_Modul(ByVal pvm, ByVal garleren_Modul) As Galnelio.Artikel.PVModul
         Dim angabe As ArtikelText
-        Dim modul As PVModul
+        Dim modul As Galnelio.Artikel.PVModul
         modul = pvm
 
         'Bezeichnungen übertragen
@@ -209,11 +209,11 @@ Partial Module ModDatenbankGarleRen
         Dim zusatzLaengeMitRahmen As Integer = 50
 
         'Breite
-        arrGroessen.Add(New System.Drawing.Size(CType(modul, PVModul).Laenge_mm + zusatzBreiteMitRahmen, CType(modul, PVModul).Breite_mm))
+        arrGroessen.Add(New System.Drawing.Size(CType(modul, Galnelio.Artikel.PVModul).Laenge_mm + zusatzBreiteMitRahmen, CType(modul, Galnelio.Artikel.PVModul).Breite_mm))
         'Länge
-        arrGroessen.Add(New System.Drawing.Size(CType(modul, PVModul).Laenge_mm, CType(modul, PVModul).Breite_mm))
+        arrGroessen.Add(New System.Drawing.Size(CType(modul, Galnelio.Artikel.PVModul).Laenge_mm, CType(modul, Galnelio.Artikel.PVModul).Breite_mm))
         'Modulgrenze
-        arrGroessen.Add(New System.Drawing.Size(CType(modul, PVModul).Laenge_mm + zusatzLaengeMitRahmen, CType(modul, PVModul).Breite_mm + zusatzBreiteMitRahmen))
+        arrGroessen.Add(New System.Drawing.Size(CType(modul, Galnelio.Artikel.PVModul).Laenge_mm + zusatzLaengeMitRahmen, CType(modul, Galnelio.Artikel.PVModul).Breite_mm + zusatzBreiteMitRahmen))
 
         Return arrGroessen
     End Function
@@ -224,7 +224,7 @@ Partial Module ModDatenbankGarleRen
 
 #End Region
 
-    Public Function getRahmenArten(ByVal arrPVModule As List(Of PVModul)) As List(Of Typ.PVModulrahmen)
+    Public Function getRahmenArten(ByVal arrPVModule As List(Of Galnelio.Artikel.PVModul)) As List(Of Typ.PVModulrahmen)
         Dim arrRahmenArten As New List(Of Typ.PVModulrahmen)
         For Each modul In arrPVModule
             ' Skips panels with no frame or with a frame whose TextKey is empty. Each frame is

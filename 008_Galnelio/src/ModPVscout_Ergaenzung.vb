@@ -126,4 +126,12 @@ Partial Public Module ModPVscout
         Return CStr(p_Nummer)
     End Function
 
+    ''' <summary>
+    ''' Stands for the decoding of the code's hidden strings (ModDatenbankGarleRen). It decodes nothing:
+    ''' the argument is returned as it is.
+    ''' </summary>
+    Friend Function decryptMySystem(ByVal p_Text As String) As String
+        Return p_Text
+    End Function
+
 End Module
