@@ -227,7 +227,7 @@ Partial Public Module ModPVscout
     Public Function getAnzahlLokaleStandorte() As Integer
         Dim anz As Integer = 0
         ' If the directory structure is Nothing, the count is 0 and no loop runs.
-        Dim struktur As String() = CType(getVerzeichnisStruktur(getPfadStandorte()), String())
+        Dim struktur As String() = CType(getVerzeichnisStruktur(getDatenbankPfad()), String())
         If struktur Is Nothing Then Return anz
 
         For Each p As String In struktur

@@ -1,6 +1,7 @@
 ' Module members that only the modrest parts of ModPVscout ask for: the licence and feature checks and
 ' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing,
-' the live maker IDs of the article catalogues (ModDatenbank*), the main window and project accessors.
+' the live maker IDs of the article catalogues (ModDatenbank*), the main window and project accessors, small
+' text, list and database helpers.
 Partial Public Module ModPVscout
 
     ''' <summary>
@@ -132,6 +133,45 @@ Partial Public Module ModPVscout
     ''' </summary>
     Friend Function decryptMySystem(ByVal p_Text As String) As String
         Return p_Text
+    End Function
+
+    ''' <summary>
+    ''' True for Nothing, an empty text and an empty list.
+    ''' </summary>
+    Friend Function LeerOderNothing(ByVal p_Wert As Object) As Boolean
+        If p_Wert Is Nothing Then Return True
+        If TypeOf p_Wert Is String Then Return CStr(p_Wert).Length = 0
+        If TypeOf p_Wert Is ICollection Then Return CType(p_Wert, ICollection).Count = 0
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Appends a field to a line: the separator goes between fields, not before the first.
+    ''' </summary>
+    Friend Function sepFuegeAnStringAn(ByVal p_Text As String, ByVal p_Anhang As String, ByVal p_Separator As String) As String
+        If String.IsNullOrEmpty(p_Text) Then Return p_Anhang
+        Return p_Text & p_Separator & p_Anhang
+    End Function
+
+    ''' <summary>
+    ''' Whether an article of the databases is available.
+    ''' </summary>
+    Friend Function istVerfuegbar(ByVal p_Artikel As Galnelio.Artikel.Artikel) As Boolean
+        Return p_Artikel IsNot Nothing AndAlso p_Artikel.ArtikelIstVerfuegbar
+    End Function
+
+    ''' <summary>
+    ''' The folder of the product databases, ending in a separator.
+    ''' </summary>
+    Friend Function getDatenbankPfad() As String
+        Return getPfadDatabaseInklDirectorySeparatorChar()
+    End Function
+
+    ''' <summary>
+    ''' Writes a database list to its file in the folder given, in the flavour given.
+    ''' </summary>
+    Friend Function Serialisieren(Of T)(ByVal p_Pfad As String, ByVal p_Objekt As T, ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType, ByVal p_boOverwrite As Boolean) As Boolean
+        Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(p_Pfad, p_Objekt, p_Typ, p_boOverwrite)
     End Function
 
 End Module
