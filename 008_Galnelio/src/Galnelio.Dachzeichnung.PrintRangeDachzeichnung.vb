@@ -1,15 +1,15 @@
+Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
 
 #Region "Konstanten und Members"
 
-    Private m_penSchieneRand As Pen
 
 #End Region
 
 #Region "Dachzeichnung Gewichtsverteilung"
 
-    Private Sub drucke_Dachzeichnung_BallastGewichtGegenAbheben(ByVal p_ursprung As System.Drawing.PointF, ByVal p_arrDachpunkte() As System.Drawing.PointF, ByVal p_faktor As Single, ByVal p_ddz As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub drucke_Dachzeichnung_BallastGewichtGegenAbheben(ByVal p_ursprung As System.Drawing.PointF, ByVal p_arrDachpunkte() As System.Drawing.PointF, ByVal p_faktor As Single, ByVal p_ddz As Global.PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim objListeSchwerkraefte As List(Of Drawing.Drawing2D.GraphicsPath)
         Dim objListeTexte As List(Of String)
         Dim arrTypen As List(Of Galnelio.Dachzeichnung.enumDisturbObjektType)
@@ -219,3 +219,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 
 End Class
+End Namespace

@@ -1,3 +1,4 @@
+Namespace Galnelio.PVscout
 Partial Public Class PrintRangeAuslegung
     Inherits Galnelio.PVscout.PrintRange
 
@@ -29,11 +30,11 @@ Partial Public Class PrintRangeAuslegung
 
         ' The capped output row appears only under the 70 % or 60 % rule. With no feed-in
         ' management or no rule set, the row is skipped.
-        If ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SIEBZIG_PROZENT_REGEL Then
+        If Global.ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SIEBZIG_PROZENT_REGEL Then
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.cHelper.toFormatedString(CDbl(p_verschaltung.DieOptimierteNennleistung(0.7))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
-        ElseIf ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SECHSZIG_PROZENT_REGEL Then
+        ElseIf Global.ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SECHSZIG_PROZENT_REGEL Then
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.cHelper.toFormatedString(CDbl(p_verschaltung.DieOptimierteNennleistung(0.6))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
@@ -48,10 +49,10 @@ Partial Public Class PrintRangeAuslegung
 
         ' CType throws InvalidCastException unless the inverter is a
         ' PVscout.Artikel.Wechselrichter.
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(CType(p_verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).MaxDCSpannung)), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(CType(p_verschaltung.Wechselrichter, Global.PVscout.Artikel.Wechselrichter).MaxDCSpannung)), Labelwidth, "", 0)
 
-        If ModPVscout.g_projekt.istBlindleistungAktiv Then
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(ModPVscout.g_projekt.get_Blindleistungs_Faktor())), Labelwidth, "", 0)
+        If Global.ModPVscout.g_projekt.istBlindleistungAktiv Then
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(Global.ModPVscout.g_projekt.get_Blindleistungs_Faktor())), Labelwidth, "", 0)
         End If
 
         _Wechselrichter = Nothing
@@ -97,3 +98,4 @@ Partial Public Class PrintRangeAuslegung
 #End Region
 
 End Class
+End Namespace

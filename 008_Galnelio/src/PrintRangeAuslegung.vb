@@ -7,6 +7,7 @@ Imports Galnelio.CAD.Transformations
 Imports Galnelio.CAD
 Imports PVscout.Artikel
 Imports Galnelio.Dachzeichnung
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeAuslegung
     Inherits Galnelio.PVscout.PrintRange
@@ -18,109 +19,89 @@ Partial Public Class PrintRangeAuslegung
     ''' Variable für die Anzahl der Verschaltungsblöcke pro Seite Logik
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_SeiteKabelStreckenVorgabe As Boolean
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuelleSeiteWegenDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuellerIndexDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_wieVieleSeiteWegenDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verkabelungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuelleSeiteWegenDenKabelStrecken As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verkabelungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_wieVieleSeiteWegenDenKabelStrecken As Integer
 
 
     ''' <summary>
     ''' Alle Verschaltungen, wobei Verschaltungen mit gleichem Aufbau nur einmal vorkommen
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_arrVerschaltungen As List(Of Galnelio.Auslegung.Verschaltung)
 
     ''' <summary>
     ''' Anzahl der einzelnen Verschaltungen, wie oft kommt eine Verschaltung im Projekt vor
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_arrVerschaltungenWieOft As List(Of Integer)
 
     ''' <summary>
     ''' Höhe des Schaltbildes
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_AuslegungSchaltbildHeight As Single
 
     ''' <summary>
     ''' Breite des Schaltbildes, der Platz den die Verschaltung/ Verkabelung um den Modulstring herum benötigen
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_AuslegungSchaltbildWidth As Single
 
     ''' <summary>
     ''' der Prozentuale Anteil vom gesamten Schaltbild der für die Striche reserviert ist, anders ausgedrückt, um wieviel Prozent (von 100 Prozent) muss die Schaltbildhöhe reduziert werden damit die Verkablung dazupasst.
     ''' </summary>
-    Private m_verkabelungProzentGesamteSchaltBildHoeheZuKabelStrichHoehe As Integer
 
     ''' <summary>
     ''' die Höhe eines Kabelstrich in (mm)
     ''' </summary>
-    Private m_verkabelungStrichHoehe As Single
 
 
     ''' <summary>
     ''' welche X-Koordinate hat sich als Maximum indiziert
     ''' </summary>
-    Private m_real_maxX As Single
     ''' <summary>
     ''' Subtracted together with m_randRechts from m_real_maxX to give the diagram width.
     ''' </summary>
-    Private m_randLinks As Single
-    Private m_randRechts As Single
 
     ''' <summary>
     ''' in welcher Reihenfolge die Verschaltungen auf der jeweiligen Seite gedruckt werden
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_verkabelungVerschaltungIDAufSeiteIndex() As Integer
 
 
     ''' <summary>
     ''' wieviele Verkabelungen (Kabelstränge) sind auf einer Seite zu drucken
     ''' </summary>
-    Private m_verkabelungAnzahlVonKabelstreckenAufEinerSeite As Integer
     ''' <summary>
     ''' Set back to 0 on every init_Verkabelung.
     ''' </summary>
-    Private m_verkabelungStrangZahler As Integer
     ''' <summary>
     ''' Scratch list for the duplicate check. It is emptied after each strand and at the end of
     ''' init_Verkabelung.
     ''' </summary>
-    Private m_verkabelungKabelstreckenListePrinting As List(Of KabelStrecke)
 
     ''' <summary>
     ''' Font used for the footer text and the hint text.
     ''' </summary>
-    Private m_FontFusszeileDachhaken As System.Drawing.Font
 
 #End Region
 
@@ -441,3 +422,4 @@ Partial Public Class PrintRangeAuslegung
 
 
 End Class
+End Namespace

@@ -1,3 +1,4 @@
+Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
 
@@ -40,3 +41,4 @@ Partial Public Class PrintRangeDachzeichnung
         BemassungAussenabmessungen = 11
     End Enum
 End Class
+End Namespace

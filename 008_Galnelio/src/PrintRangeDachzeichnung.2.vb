@@ -1,4 +1,5 @@
 Imports Galnelio.Typ
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
 
@@ -9,56 +10,25 @@ Partial Public Class PrintRangeDachzeichnung
     ''' preset AndAlso the page's allow_ check, so a page prints only if it is both wanted and
     ''' possible for the current roof.
     ''' </summary>
-    Private m_SeiteGesamtansichtDrucken As Boolean
-    Private m_SeiteGesamtansichtDruckenVorgabe As Boolean
 
-    Private m_SeiteAluGridDrucken As Boolean
-    Private m_SeiteAluGridInfoDrucken As Boolean
-    Private m_SeiteAluGridDruckenVorgabe As Boolean
 
-    Private m_SeiteFixZInfoDrucken As Boolean
-    Private m_SeiteFixZInfoDruckenVorgabe As Boolean
 
-    Private m_SeiteZenlalioInfoDrucken As Boolean
-    Private m_SeiteZenlalioInfoDruckenVorgabe As Boolean
 
-    Private m_SeiteDachhakenrasterDrucken As Boolean
-    Private m_SeiteDachhakenrasterDruckenVorgabe As Boolean
 
-    Private m_SeiteDachBallastgegenAbheben As Boolean
-    Private m_SeiteDachBallastgegenAbhebenVorgabe As Boolean
 
-    Private m_SeiteBemassungAbsolutInnenDrucken As Boolean
-    Private m_SeiteBemassungAbsolutInnenDruckenVorgabe As Boolean
 
-    Private m_SeiteBemassungAussenabmessungenDrucken As Boolean
-    Private m_SeiteBemassungAussenabmessungenDruckenVorgabe As Boolean
 
-    Private m_SeiteBemassungAbsolutAussenDrucken As Boolean
-    Private m_SeiteBemassungAbsolutAussenDruckenVorgabe As Boolean
 
-    Private m_SeiteBemassungRelativAussenDrucken As Boolean
-    Private m_SeiteBemassungRelativAussenDruckenVorgabe As Boolean
 
-    Private m_SeiteInfoBloeckeDrucken As Boolean
-    Private m_SeiteInfoBloeckeDruckenVorgabe As Boolean
 
-    Private m_SeiteStrangverschaltungDeckblattDrucken As Boolean
-    Private m_SeiteStrangverschaltungDeckblattDruckenVorgabe As Boolean
 
-    Private m_SeiteStrangverschaltungDrucken As Boolean
-    Private m_SeiteStrangverschaltungDruckenVorgabe As Boolean
 
-    Private m_SeiteStrangverschaltungVerkabelungDrucken As Boolean
 
-    Private m_SeiteVerschattungDrucken As Boolean
-    Private m_SeiteVerschattungDruckenVorgabe As Boolean
 
 
     ''' <summary>
     ''' When m_DDZ is Nothing, every allow_ check returns False.
     ''' </summary>
-    Private m_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung
 
     Private Function getHauptueberschrift(ByVal p_Hauptueberschrift As String, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_XtraShort As Boolean) As String
         Dim Bezeichnung As String
@@ -134,20 +104,20 @@ Partial Public Class PrintRangeDachzeichnung
         ' runtime type throws InvalidCastException, and m_DDZ being Nothing throws
         ' NullReferenceException. AndAlso skips the cast entirely when the preset is off.
         m_SeiteAluGridDrucken = m_SeiteAluGridDruckenVorgabe AndAlso
-            (DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100 OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS)
+            (DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100 OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS)
 
         m_SeiteFixZInfoDrucken = m_SeiteFixZInfoDruckenVorgabe AndAlso
-            DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
+            DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
 
         m_SeiteZenlalioInfoDrucken = m_SeiteZenlalioInfoDruckenVorgabe AndAlso
-            (DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST OrElse
-             DirectCast(CObj(m_DDZ), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED)
+            (DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST OrElse
+             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED)
 
         ' The info page has no preset of its own. It is printed exactly when the AluGrid page is
         ' printed.
@@ -194,7 +164,7 @@ Partial Public Class PrintRangeDachzeichnung
         If m_DDZ.Dachart.IstSchraegdach Then
             Return True
         End If
-        If TypeOf m_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf m_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
             Return True
         End If
         Return False
@@ -207,10 +177,10 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' Only these four mounting systems on a flat roof get the ballast page. Every other system
         ' returns False whatever the roof.
-        If TypeOf m_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf m_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
             If m_DDZ.Dachart = Dachart.FLACHDACH Then Return True
             Return False
-        ElseIf TypeOf m_DDZ.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+        ElseIf TypeOf m_DDZ.Gestell Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
             If m_DDZ.Dachart = Dachart.FLACHDACH Then Return True
             Return False
         ElseIf TypeOf m_DDZ.Gestell Is Renvotro.Gestellsystem.Basis Then
@@ -280,7 +250,7 @@ Partial Public Class PrintRangeDachzeichnung
         If m_DDZ Is Nothing Then Return False
         If m_DDZ.Breite = 0 AndAlso m_DDZ.Hoehe = 0 Then Return False
 
-        If TypeOf m_DDZ.Gestell Is PVscout.Gestellsystem.Calnovia.AluGrid100 Then
+        If TypeOf m_DDZ.Gestell Is Global.PVscout.Gestellsystem.Calnovia.AluGrid100 Then
             Return False
         End If
         Return True
@@ -299,3 +269,4 @@ Partial Public Class PrintRangeDachzeichnung
     End Function
 
 End Class
+End Namespace

@@ -11,6 +11,7 @@ Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.Dachzeichnung.Helper
 Imports Galnelio.Sprache
 Imports Galnelio.Statik
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
 	Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -42,7 +43,6 @@ Partial Public Class PrintRangeDachzeichnung
 	Private m_FontFusszeileDachhaken As Font = New Drawing.Font("", 6, FontStyle.Regular)
 	Private m_aktuellerBlockIndex As Integer = 0
 	Private m_aktuelleZeilenNummer As Integer = 0
-	Private m_schwarzweiss As Boolean
 
 #End Region
 #Region "Properties"
@@ -121,3 +121,4 @@ Partial Public Class PrintRangeDachzeichnung
 
 #End Region
 End Class
+End Namespace

@@ -1,5 +1,6 @@
 Imports System.Drawing.Drawing2D
 Imports PVscout.Dachzeichnung
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -129,9 +130,9 @@ Partial Public Class PrintRangeDachzeichnung
         arrayGestell = Nothing
         ' Frame rails are drawn only for Obrotor (except Trapez), ReLight east-west and Zenlalio
         ' frames. For every other frame the array stays Nothing.
-        If (TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor OrElse TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung) AndAlso Not TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.Trapez Then
+        If (TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor OrElse TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung) AndAlso Not TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.Trapez Then
             arrayGestell = p_DDZ.getGestellSchienen(-1)
-        ElseIf TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+        ElseIf TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
             arrayGestell = p_DDZ.getGestellSchienen(-1)
         End If
 
@@ -200,7 +201,7 @@ Partial Public Class PrintRangeDachzeichnung
         arrayModulflaecheQuer = p_DDZ.getModulflaechenQuer(-1)
 
         If p_Dachseite = DachSeite.BemasstAbsolutInnerhalb OrElse p_Dachseite = DachSeite.BemasstAbsolutAusserhalb OrElse p_Dachseite = DachSeite.BemasstRelativInnerhalb OrElse p_Dachseite = DachSeite.BemasstRelativAusserhalb Then
-            If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Welvotia.Garleren Then
+            If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Welvotia.Garleren Then
                 ' Garleren frames also get a legend on dimensioned pages. The legend takes the right
                 ' quarter of the page but still receives the full p_printingArea. Example: a width
                 ' of 800 leaves 600 for the sketch.
@@ -244,7 +245,7 @@ Partial Public Class PrintRangeDachzeichnung
 
             ' A Garleren frame on the hook-grid page with a legend shrinks the width twice. Example:
             ' 800 becomes 600, then 450.
-            If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Welvotia.Garleren AndAlso p_Dachseite = DachSeite.Dachhakenraster Then
+            If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Welvotia.Garleren AndAlso p_Dachseite = DachSeite.Dachhakenraster Then
                 rectArea.Width = rectArea.Width - rectArea.Width / 4
                 drucke_Dachzeichnung_GarlerenLegende(p_printingArea, p_DDZ, p_Dachseite)
             End If
@@ -358,7 +359,7 @@ Partial Public Class PrintRangeDachzeichnung
             Case DachSeite.Dachhakenraster, DachSeite.BemassungAussenabmessungen
                 ' Rafters and purlins are left out on flat roofs and under ReDuceEinlagigTrapez.
                 ' They are drawn first so everything else lies over them.
-                If Not p_DDZ.Dach.IstFlachdach AndAlso Not TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez Then
+                If Not p_DDZ.Dach.IstFlachdach AndAlso Not TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez Then
                     drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arraySparren, m_brushSparren, m_penSparrenRand, printingFactor, True, False, BemassungsArtenDachzeichnung.keineBemassung)
                     drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayPfetten, m_brushPfetten, m_penPfettenRand, printingFactor, True, False, BemassungsArtenDachzeichnung.keineBemassung)
                 End If
@@ -371,7 +372,7 @@ Partial Public Class PrintRangeDachzeichnung
                 ' one of the two page flags is set. The hook-grid flag is tested first, so it wins
                 ' when both are set. Both branches draw the same thing with a pen width of
                 ' printingFactor * 0.1.
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
                     strichFaktorObrotor = 0.1
                     If m_SeiteDachhakenrasterDrucken Then
                         If CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
@@ -390,7 +391,7 @@ Partial Public Class PrintRangeDachzeichnung
                     End If
                 End If
 
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
                     strichFaktorZenlalio = 0.1
                     If m_SeiteDachhakenrasterDrucken Then
                         If CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
@@ -452,7 +453,7 @@ Partial Public Class PrintRangeDachzeichnung
                 ' Only Obrotor distinguishes the two flags: the hook grid gets fixing points and
                 ' ballast gets Obrotor ballast points. Zenlalio and the Basis frames draw fixing
                 ' points in both cases.
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
                     If m_SeiteDachhakenrasterDrucken Then
                         drucke_Dachzeichnung_Befestigungspunkte(ptOffset, ExportPointArray, printingFactor, CType(p_DDZ, DatenDachzeichnung))
                     ElseIf m_SeiteDachBallastgegenAbheben Then
@@ -460,7 +461,7 @@ Partial Public Class PrintRangeDachzeichnung
                     End If
                 End If
 
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
                     If m_SeiteDachhakenrasterDrucken Then
                         drucke_Dachzeichnung_Befestigungspunkte(ptOffset, ExportPointArray, printingFactor, CType(p_DDZ, DatenDachzeichnung))
                     ElseIf m_SeiteDachBallastgegenAbheben Then
@@ -550,14 +551,14 @@ Partial Public Class PrintRangeDachzeichnung
                 ' and ballast data exist, whatever the page flags say. Obrotor Trapez is
                 ' excluded here but not on the hook-grid page. Pen width is printingFactor * 0.1,
                 ' e.g. factor 8 gives 0.8.
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor AndAlso Not TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.Trapez AndAlso CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor AndAlso Not TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.Trapez AndAlso CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
                     For Each entry As KeyValuePair(Of Color, List(Of GraphicsPath)) In CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m()
                         Dim myPenBallast As New Pen(entry.Key, CSng(printingFactor * 0.1))
                         drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, entry.Value.ToArray(), Brushes.Transparent, myPenBallast, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
                     Next
                 End If
 
-                If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio AndAlso CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
+                If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio AndAlso CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m() IsNot Nothing Then
                     For Each entry As KeyValuePair(Of Color, List(Of GraphicsPath)) In CType(p_DDZ, DatenDachzeichnung).getBallastFarbeEckpunkteVonLinksUnten_m()
                         Dim myPenBallast As New Pen(entry.Key, CSng(printingFactor * 0.1))
                         drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, entry.Value.ToArray(), Brushes.Transparent, myPenBallast, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
@@ -584,3 +585,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 
 End Class
+End Namespace

@@ -2,6 +2,7 @@ Option Explicit On
 Option Strict On
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -201,3 +202,4 @@ Partial Public Class PrintRangeDachzeichnung
     End Function
 #End Region
 End Class
+End Namespace

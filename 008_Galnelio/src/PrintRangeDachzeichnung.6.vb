@@ -3,6 +3,7 @@ Imports Galnelio.PVscout.PrintEngine
 Imports Galnelio.PVscout.ConstantsPrinting
 Imports System.Drawing.Drawing2D
 Imports Galnelio.Dachzeichnung.Data
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -376,3 +377,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 
 End Class
+End Namespace

@@ -4,6 +4,7 @@ Imports System.Collections.Generic
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
+Namespace Galnelio.PVscout
 
 ''' <summary>
 ''' Constains the partial of PrintRangeDachzeichnung.
@@ -308,3 +309,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 
 End Class
+End Namespace

@@ -1,4 +1,5 @@
 Imports Galnelio.Druck.Dimensioning
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -113,7 +114,7 @@ Partial Public Class PrintRangeDachzeichnung
             abstandPfeil = 0.25F
             ' p_DDZ must be a DatenDachzeichnung here; otherwise TryCast yields Nothing and the
             ' .PfadeVertikal access throws a NullReferenceException.
-            anzahl = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal.Length
+            anzahl = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal.Length
             ' Column counter for the section dimensions. The loop uses columns anzahl down to 2,
             ' and versatz keeps anzahl+1 so the side dimensions start one column further out.
             ' Example: anzahl=4 gives sections in columns 4, 3, 2 and side dimensions from column
@@ -137,11 +138,11 @@ Partial Public Class PrintRangeDachzeichnung
                     zusatzOben = 0.05F
                     zusatzUnten = 0
                 Else
-                    hoeheUnten = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().Y * p_faktor
+                    hoeheUnten = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().Y * p_faktor
                     abstandPfeil = 0.25F
                 End If
 
-                hoeheOben = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(i).GetBounds().Y * p_faktor
+                hoeheOben = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(i).GetBounds().Y * p_faktor
                 punktOben = New PointF(ursprung.X + abstandMasspfeileSeite * position, ursprung.Y - hoeheOben)
                 punktUnten = New PointF(ursprung.X + abstandMasspfeileSeite * position, ursprung.Y - hoeheUnten)
 
@@ -156,7 +157,7 @@ Partial Public Class PrintRangeDachzeichnung
 
                 Me.Graphics.DrawDimension(stift, New PointF(punktOben.X, punktOben.Y + abstandPfeil + zusatzOben), DimensionArrowHeadDirection.Up, New PointF(punktUnten.X, punktUnten.Y - abstandPfeil - zusatzUnten), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Page X of the last vertical path's left edge, where the top extension line ends.
-                endeLinie = ursprung.X - (breiteDach - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().X * p_faktor)
+                endeLinie = ursprung.X - (breiteDach - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().X * p_faktor)
 
                 If abstandPfeil > 0 Then
                     Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + abstandMasspfeileSeite * position, punktOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinie, punktOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
@@ -209,7 +210,7 @@ Partial Public Class PrintRangeDachzeichnung
             'Maßkette unterhalb der Dachzeichnung
             abstandPfeil = 0.25F
             versatz = 0
-            anzahl = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal.Length
+            anzahl = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal.Length
             position = anzahl + versatz
             zusatzLinks = 0
             abstandRechts = 0
@@ -226,14 +227,14 @@ Partial Public Class PrintRangeDachzeichnung
                     abstandRechts = 0
                     abstandLinks = 0.3F
                 Else
-                    rechtsAbschnitt = breiteDach - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().X * p_faktor
+                    rechtsAbschnitt = breiteDach - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().X * p_faktor
                     abstandPfeil = 0.25F
                     zusatzLinks = 0
                     abstandRechts = 0.55F
                     abstandLinks = 0
                 End If
 
-                linksAbschnitt = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(reihe - versatz - 1).GetBounds().X * p_faktor
+                linksAbschnitt = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(reihe - versatz - 1).GetBounds().X * p_faktor
                 ' Rows step up from the main width line by half the spacing. Example: offset 24
                 ' with 3 rows gives spacing 8, so row 3 sits 24-12=12 below the roof and row 1
                 ' sits 20 below it.
@@ -249,7 +250,7 @@ Partial Public Class PrintRangeDachzeichnung
                 Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - abstandLinks + abstandPfeil + zusatzLinks, posMasspfeileBgLinks.Y), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - abstandRechts, posMasspfeileBgRechts.Y), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Extension lines run from each dimension row up to the top edge of the last
                 ' horizontal path.
-                fussY = ursprung.Y - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().Y * p_faktor
+                fussY = ursprung.Y - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().Y * p_faktor
                 ' The extension lines use reihe while the dimension uses position. Both are equal
                 ' only because versatz is 0.
                 Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - zusatzLinks, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgLinks.X - zusatzLinks, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
@@ -275,3 +276,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 #End Region
 End Class
+End Namespace

@@ -4,6 +4,7 @@ Imports Galnelio.Dachzeichnung
 Imports Galnelio.Helper
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -344,3 +345,4 @@ Partial Public Class PrintRangeDachzeichnung
 
 #End Region
 End Class
+End Namespace

@@ -1,3 +1,4 @@
+Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
 
@@ -167,3 +168,4 @@ Partial Public Class PrintRangeDachzeichnung
 
 
 End Class
+End Namespace

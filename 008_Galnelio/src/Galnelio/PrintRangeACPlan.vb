@@ -2,20 +2,17 @@ Imports Galnelio.ACAnschlussPlan
 Imports Galnelio.PVscout
 Imports Galnelio.Helper
 
-Namespace Galnelio
+Namespace Galnelio.PVscout
     Partial Public Class PrintRangeACPlan
         Inherits PVscout.PrintRange
 
         ''' <summary>
         ''' Used for every cell of both tables and for the row height measurement.
         ''' </summary>
-        Private m_fontArial10Regular As System.Drawing.Font
-        Private m_Projekt As Projekt
         ''' <summary>
         ''' Vertical print position shared by both tables. The row calls read it rather than a local
         ''' offset.
         ''' </summary>
-        Private m_CursorY As Single
 
 #Region "Hauptleitung"
 

@@ -1,6 +1,6 @@
 Imports Galnelio.Interface
 
-Namespace PVscout
+Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
 
@@ -96,28 +96,28 @@ Partial Public Class PrintRangeDachzeichnung
         ' Velterex values replace the snow and wind rows only when the project's Velterex ballast
         ' has been computed. Otherwise the general load rows follow. p_DDZ must be a
         ' DatenDachzeichnung, or CType throws.
-        If TypeOf CType(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition Is PVscout.BaseGestellsystem.Velterex AndAlso ModPVscout.g_projekt.VelterexBallastBerechnet Then
+        If TypeOf CType(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition Is Global.PVscout.BaseGestellsystem.Velterex AndAlso Global.ModPVscout.g_projekt.VelterexBallastBerechnet Then
             'Velterex
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexFlaeche") & ":", FontStandard, CStr(ModPVscout.g_projekt.VelterexFlaechenlast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexBallast") & ":", FontStandard, CStr(ModPVscout.g_projekt.VelterexBallast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexFlaeche") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexFlaechenlast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexBallast") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexBallast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
         Else
             ' Item1 is the ground snow load and Item2 the wind load, both in kN/m². Both are read
             ' below when a zone is set.
-            my_auflast = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(ModPVscout.g_projekt, CType(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung))
+            my_auflast = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(Global.ModPVscout.g_projekt, CType(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung))
 
             Try
                 ' An unknown country and region combination throws. The catch leaves my_ci as
                 ' Nothing, which skips only the combined snow and wind row.
-                my_ci = Globalization.CultureInfo.GetCultureInfo(ModPVscout.g_projekt.eigeneDaten.eigeneDaten_Land, ModPVscout.g_projekt.eigeneDaten.eigeneDaten_Region)
-                my_standort = ModPVscout.g_projekt.Standort
+                my_ci = Globalization.CultureInfo.GetCultureInfo(Global.ModPVscout.g_projekt.eigeneDaten.eigeneDaten_Land, Global.ModPVscout.g_projekt.eigeneDaten.eigeneDaten_Region)
+                my_standort = Global.ModPVscout.g_projekt.Standort
             Catch ex As Exception
                 my_ci = Nothing
             End Try
 
             'Schneelast
-            If ModPVscout.g_projekt.Schneelastzone IsNot Nothing Then
+            If Global.ModPVscout.g_projekt.Schneelastzone IsNot Nothing Then
                 ' The zone name and the load rounded to two decimals share one value column.
-                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeLastzone") & ":", FontStandard, ModPVscout.g_projekt.Schneelastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item1, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeLastzone") & ":", FontStandard, Global.ModPVscout.g_projekt.Schneelastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item1, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
             Else
                 ' Without a snow zone the label still appears, with an empty value.
                 p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeLast") & ":", FontStandard, String.Empty, my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
@@ -126,7 +126,7 @@ Partial Public Class PrintRangeDachzeichnung
             'Dachlast
             If my_ci IsNot Nothing Then
                 If p_DDZ IsNot Nothing Then
-                    my_dach = CType(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).Dach
+                    my_dach = CType(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).Dach
                     If my_dach IsNot Nothing Then
                         my_lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(my_ci, my_standort, my_dach, True, False)
                         If my_lastberechnung IsNot Nothing Then
@@ -137,13 +137,13 @@ Partial Public Class PrintRangeDachzeichnung
             End If
 
             'Windlast
-            If ModPVscout.g_projekt.Windlastzone IsNot Nothing Then
+            If Global.ModPVscout.g_projekt.Windlastzone IsNot Nothing Then
                 ' Without a wind zone, no wind row is printed at all.
-                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Windlast") & ":", FontStandard, ModPVscout.g_projekt.Windlastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Windlast") & ":", FontStandard, Global.ModPVscout.g_projekt.Windlastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
             End If
         End If
 
-        If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
             If Not p_isAbheben Then
                 'Schienen
                 my_anzahlLaenge2 = 0
@@ -172,11 +172,11 @@ Partial Public Class PrintRangeDachzeichnung
                 ' Assumes that a BasisGestellObrotor rack always comes with a Obrotor system
                 ' definition. With any other definition TryCast yields Nothing and reading the
                 ' property throws. p_DDZ must also be a DatenDachzeichnung.
-                If TryCast(TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m > 0 Then
-                    my_laenge1 = TryCast(TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m
+                If TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m > 0 Then
+                    my_laenge1 = TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m
                 End If
-                If TryCast(TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, PVscout.BaseGestellsystem.Obrotor).Schienenlaenge2_m > 0 Then
-                    my_laenge2 = TryCast(TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, PVscout.BaseGestellsystem.Obrotor).Schienenlaenge2_m
+                If TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge2_m > 0 Then
+                    my_laenge2 = TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge2_m
                 End If
                 ' Gross is the longer of the two stock lengths and Klein the shorter. A length
                 ' that is not above 0 counts as 0, and a Klein of 0 means no short pieces are
@@ -344,7 +344,7 @@ Partial Public Class PrintRangeDachzeichnung
 
                 ' With length 1 configured, side and cross rail totals get separate rows. Without
                 ' it, only the cross rail total is printed, under the plain rail length label.
-                If TryCast(TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m > 0 Then
+                If TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m > 0 Then
                     p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Schienenlaenge") & ":", FontStandard, CStr(my_summeLaenge) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                     p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Querschienenlaenge") & ":", FontStandard, CStr(my_summeQuer) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 Else
@@ -362,7 +362,7 @@ Partial Public Class PrintRangeDachzeichnung
             End If
         End If
 
-        If TypeOf p_DDZ.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
             If p_isAbheben Then
                 'Schienen der Abhebesicherung
                 my_summeAbheben = 0

@@ -4,7 +4,7 @@ Imports Galnelio.Serialisation
 Imports Infragistics2.Documents.Report.Text
 
 
-Namespace Galnelio.Druck
+Namespace Galnelio.PVscout
 
     Partial Public Class PrintRangeDCPlan
         Inherits Galnelio.PVscout.PrintRange
@@ -15,48 +15,29 @@ Namespace Galnelio.Druck
         ''' <summary>
         ''' Above this string count only part is drawn and a gap marker is added.
         ''' </summary>
-        Private m_MaxAnzahlStraenge As Single
 
         ''' <summary>
         ''' Height of one pair slot, also the step between pairs.
         ''' </summary>
-        Private m_HightStraengeMitYSS1 As Single
-
-        Private m_WidthStaenge As Single
 
 
-        Private m_HightWR As Single
-
-        Private m_WidthWR As Single
-
-        Private m_HightWRMitDCF As Single
-
-        Private m_HightDCF As Single
-
-        Private m_WidthDCF As Single
 
 
-        Private m_HightInnenDCF As Single
 
-        Private m_WidthYstecker As Single
 
-        Private m_WidthletungszusammenFuehrung As Single
 
-        Private m_XposMitteBezugsRechteck As Single
 
-        Private m_XPosStaenge As Single
 
-        Private m_xPosWR As Single
 
-        Private m_yPosWR As Single
 
-        Private m_xPosDCF As Single
 
-        Private m_xPosYSTStufe1 As Single
 
-        Private m_xPosleitungszusammenFuehrung1 As Single
 
-        Private m_xPosleitungszusammenFuehrung4 As Single
+
+
+
+
+
 
 #End Region
 

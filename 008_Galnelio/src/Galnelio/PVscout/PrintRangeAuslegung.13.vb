@@ -43,8 +43,8 @@ Partial Public Class PrintRangeAuslegung
             p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("DCFreischalter"), .Bezeichnung, lWidth, "", 0)
             ' Each row's returned area is passed into the next call, so the call order here is the
             ' printed row order.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, PVscout.Artikel.Freischalter).Bemessungsstrom & " " & Report.LANG("Ampere"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Routeranzahl"), CType(p_dcFreischalter.Artikel, PVscout.Artikel.Freischalter).RouterCount & " " & Report.LANG("Stueck"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).Bemessungsstrom & " " & Report.LANG("Ampere"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Routeranzahl"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).RouterCount & " " & Report.LANG("Stueck"), lWidth, "", 0)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Schaltvermoegen") & " " & Report.LANG("Einheit"), CStr(.Schaltvermoegen), lWidth, "", 0)
 
             ' The connection row is printed only for the first entry in Anschluss.GetAll() that

@@ -29,7 +29,7 @@ Partial Public Class PrintRangeDachzeichnung
         Dim textoffset As Single
         Dim y_offset As Single
 
-        Dim farben As PVscout.Dachzeichnung.Farbeinstellungen = ModPVscout.g_FarbeinstellungenDachzeichnung
+        Dim farben As Global.PVscout.Dachzeichnung.Farbeinstellungen = ModPVscout.g_FarbeinstellungenDachzeichnung
         Dim hoehe As Single = p_printingArea.Height
         ' The legend starts to the right of the heading, so the area is narrowed by the width of
         ' the heading text.
@@ -72,7 +72,7 @@ Partial Public Class PrintRangeDachzeichnung
         Dim height As SizeF
         Dim textoffset As Single
 
-        Dim farben As PVscout.Dachzeichnung.Farbeinstellungen = ModPVscout.g_FarbeinstellungenDachzeichnung
+        Dim farben As Global.PVscout.Dachzeichnung.Farbeinstellungen = ModPVscout.g_FarbeinstellungenDachzeichnung
         Dim hoehe As Single = p_printingArea.Height
         textoffset = GetBreiteEingabeinfobereich(PrintEngine, True, p_printingArea, TranslateText(PrintEngine, 35926), GetUeberschriftFont())
         p_printingArea = PrintBereich(PrintEngine, p_printingArea, 0.0F, textoffset)
@@ -162,10 +162,10 @@ Partial Public Class PrintRangeDachzeichnung
         height = MeasureText(PrintEngine, 36578, GetDefaultFont, 100.0F)
         zeilenhoehe = height.Height
 
-        If TypeOf p_DDZ.GestellSystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
+        If TypeOf p_DDZ.GestellSystem Is Global.PVscout.Gestellsystem.Welvotia.Garleren Then
             ' The extra note prints only for this system with a system length of at least 2.4.
             ' Every other case skips straight to the blank line and the second note.
-            If Utilities.GetSystemLaenge(CType(p_DDZ.GestellSystem, PVscout.Gestellsystem.Welvotia.Garleren).Laenge) >= 2.4 Then
+            If Utilities.GetSystemLaenge(CType(p_DDZ.GestellSystem, Global.PVscout.Gestellsystem.Welvotia.Garleren).Laenge) >= 2.4 Then
                 height = PrintText(PrintEngine, TranslateText(PrintEngine, 36590), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
                 Laenge = height.Height
                 ' The note's printed height is rounded up to whole line heights, and one spare

@@ -53,7 +53,7 @@ Namespace Galnelio.PVscout
 
       ' DirectCast requires p_DDZ to be a DatenDachzeichnung, so any other drawing type throws.
       ' With no fields, only the heading and the closing line are printed.
-      For Each pointXYAbstand As PointF In DirectCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m
+      For Each pointXYAbstand As PointF In DirectCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m
 
         ' The stored field sizes get a fixed 0.087 added in X and 0.032 in Y, rounded to three
         ' decimals; an X of 1.5 prints as 1.587.
@@ -64,7 +64,7 @@ Namespace Galnelio.PVscout
 
         ' With hook gear the text also shows the size plus 0.24 in X and 0.28 in Y, so 1.587 also
         ' prints as 1.827.
-        If TypeOf p_DDZ.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren AndAlso DirectCast(p_DDZ.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).MitHakengetriebe Then
+        If TypeOf p_DDZ.Gestellsystem Is Global.PVscout.Gestellsystem.Welvotia.Garleren AndAlso DirectCast(p_DDZ.Gestellsystem, Global.PVscout.Gestellsystem.Welvotia.Garleren).MitHakengetriebe Then
           size_dummy = PrintEngine.Print(String.Format(PrintEngine.getText(L.Tools.Translate(36796)), betrag_Abstaende, betrag_AbstaendeY, betrag_Abstaende + 0.24, betrag_AbstaendeY + 0.28), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
         Else
           size_dummy = PrintEngine.Print(String.Format(PrintEngine.getText(L.Tools.Translate(36894)), betrag_Abstaende, betrag_AbstaendeY), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)

@@ -65,7 +65,7 @@ Partial Public Class PrintRangeDachzeichnung
         End If
     End Sub
 
-    Private Function erstelleAluGridRaster(ByVal p_DDZ As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal arrModule As GraphicsPath()) As Dictionary(Of Brush, List(Of GraphicsPath))
+    Private Function erstelleAluGridRaster(ByVal p_DDZ As Global.PVscout.Dachzeichnung.DatenDachzeichnung, ByVal arrModule As GraphicsPath()) As Dictionary(Of Brush, List(Of GraphicsPath))
         Dim pinselAndPathListe As New Dictionary(Of Brush, List(Of GraphicsPath))
 
         Return pinselAndPathListe

@@ -10,41 +10,29 @@ Partial Public Class PrintRangeDachzeichnung
 #Region "Seitenanzahl"
 
     ''' <summary>Anzahl der Gesamtansichtsseiten</summary>
-    Dim SeitenAnzahl_Gesamtansicht As Integer
 
     ''' <summary>Anzahl der Dachhaken-Raster-Seiten</summary>
-    Dim SeitenAnzahl_Dachhakenraster As Integer
 
     ''' <summary>Anzahl der Seiten für Ballast abheben</summary>
-    Dim SeitenAnzahl_DachBallastabheben As Integer
 
 
     ''' <summary>Anzahl der Verschattungsseiten</summary>
-    Dim SeitenAnzahl_Verschattung As Integer
 
     ''' <summary>Anzahl der Infoblockseiten</summary>
-    Dim SeitenAnzahl_InfoBloecke As Integer
 
     ''' <summary>Anzahl der absoluten BemassungsAussen-Seiten </summary>
-    Dim SeitenAnzahl_BemassungAbsolutAussen As Integer
 
     ''' <summary>Anzahl der absoluten BemassungsInnen-Seiten</summary>
-    Dim SeitenAnzahl_BemassungAbsolutInnen As Integer
 
     ''' <summary>Anzahl der Bemassung der Außenabmessungen: Breite, Höhe, Winkel</summary>
-    Dim SeitenAnzahl_BemassungAussenabmessungen As Integer
 
     ''' <summary>Anzahl der BemassungsAbstand-Seiten</summary>
-    Dim SeitenAnzahl_BemassungRelativAussen As Integer
 
     ''' <summary>Anzahl der StrangverschaltungsDeckblatt-Seiten </summary>
-    Dim SeitenAnzahl_StrangverschaltungDeckblatt As Integer
 
     ''' <summary>Anzahl der Strangverschaltungs-Seiten</summary>
-    Dim SeitenAnzahl_Strangverschaltung As Integer
 
     ''' <summary>Anzahl der Strangverschaltungs- oder Verdrahtungsseiten</summary>
-    Dim SeitenAnzahl_StrangverschaltungVerkabelung As Integer
 
 
 #End Region
@@ -149,26 +137,20 @@ Partial Public Class PrintRangeDachzeichnung
 
 
     'Font für den Infoblock
-    Private m_FontInfoblock As System.Drawing.Font
 
     'Font für Überschriften
-    Private m_FontBlockUeberschrift As System.Drawing.Font
 
     'Font für die Fußzeile
-    Private m_FontFusszeile As System.Drawing.Font
 
     'Font für die Fußzeile Dachhaken
-    Private m_FontFusszeileDachhaken As System.Drawing.Font
 
 #End Region
 
 #Region "Allgemeine Variablen"
 
     'Nummer des Blocks mit Eingabefeld
-    Private m_aktuellerBlockIndex As Integer
 
     'Nummer einer EingabeZeile innerhalb des Blocks
-    Private m_aktuelleZeilenNummer As Integer
 
 #End Region
 

@@ -177,12 +177,12 @@ Public Class PrintRangeMaterialliste
         y += 1
 
         'Seitenangabe
-        PrintEngine.doPrintText(String.Format(PVscout.Sprache.Sprache.getText(""), PrintEngine.getCurrentPageInRage(), TotalPages), m_fontArial10Regular, Drawing.Brushes.Black, New Drawing.RectangleF(p_printingArea.Left, y + 1, p_printingArea.Width, 10), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(String.Format(Global.PVscout.Sprache.Sprache.getText(""), PrintEngine.getCurrentPageInRage(), TotalPages), m_fontArial10Regular, Drawing.Brushes.Black, New Drawing.RectangleF(p_printingArea.Left, y + 1, p_printingArea.Width, 10), Druck.PrintEngine.Alignment.Middle)
         ' Leaves space for the page-number line before the header.
         y += 10
 
         '1. Ausgabe der Tabellenueberschrift
-        s_ueberschriftBezeichnung = PVscout.Sprache.Sprache.getText("") & " " & PVscout.Sprache.Sprache.getText("")
+        s_ueberschriftBezeichnung = Global.PVscout.Sprache.Sprache.getText("") & " " & Global.PVscout.Sprache.Sprache.getText("")
         groesse = PrintEngine.MeasureString(s_ueberschriftBezeichnung, m_fontArial10Bold)
         ' The header row is 2 taller than the measured bold text.
         zeilenHoeheUeberschrift = CSng(groesse.Height + 2.0)
@@ -190,15 +190,15 @@ Public Class PrintRangeMaterialliste
         ' Black-and-white output uses gray instead of the style color for the header background.
         PrintEngine.doPrintRectangle(New Drawing.SolidBrush(CType(IIf(ModDruck.AusdruckSW, Drawing.Color.Gray, Style.Color.Druck.getStuecklistenUberschriftBackcolor()), Drawing.Color)), p_printingArea.Left, y, p_printingArea.Width, zeilenHoeheUeberschrift)
 
-        PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpaltePosition_StartPosition_mm, y, m_Materialliste_SpaltePosition_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
-        PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteArtikelNummer_StartPosition_mm, y, m_Materialliste_SpalteArtikelNummer_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Left)
+        PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpaltePosition_StartPosition_mm, y, m_Materialliste_SpaltePosition_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteArtikelNummer_StartPosition_mm, y, m_Materialliste_SpalteArtikelNummer_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Left)
         PrintEngine.doPrintText(s_ueberschriftBezeichnung, m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteArtikelBezeichnung_StartPosition_mm, y, m_Materialliste_SpalteArtikelBezeichnung_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Left)
-        PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteAnzahl_StartPosition_mm, y, m_Materialliste_SpalteAnzahl_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
-        PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteVerpackungseinheit_StartPosition_mm, y, m_Materialliste_SpalteVerpackungseinheit_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
-        PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteEinheit_StartPosition_mm, y, m_Materialliste_SpalteEinheit_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteAnzahl_StartPosition_mm, y, m_Materialliste_SpalteAnzahl_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteVerpackungseinheit_StartPosition_mm, y, m_Materialliste_SpalteVerpackungseinheit_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteEinheit_StartPosition_mm, y, m_Materialliste_SpalteEinheit_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
 
         If (p_printMitPreisen) Then
-            PrintEngine.doPrintText(PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteKosten_StartPosition_mm, y, m_Materialliste_SpalteKosten_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
+            PrintEngine.doPrintText(Global.PVscout.Sprache.Sprache.getText(""), m_fontArial10Bold, New Drawing.SolidBrush(Style.Color.Druck.getHeaderTitleForecolor()), New Drawing.RectangleF(m_Materialliste_SpalteKosten_StartPosition_mm, y, m_Materialliste_SpalteKosten_Breite_mm, zeilenHoeheUeberschrift), Druck.PrintEngine.Alignment.Middle)
         End If
 
         y += zeilenHoeheUeberschrift + 1
@@ -246,7 +246,7 @@ Public Class PrintRangeMaterialliste
                     s_artikelbezeichnung = s_artikelbezeichnung & artikel.Artikel.Beschreibung1.getArtikelText()
                 End If
 
-                If (TypeOf artikel.Artikel Is PVscout.Artikel.Wechselrichterpaket) Then
+                If (TypeOf artikel.Artikel Is Global.PVscout.Artikel.Wechselrichterpaket) Then
                     ' Descriptions longer than 400 characters are cut to 380 and get "..."
                     ' appended, so a 401-character text prints as 383 characters.
                     If (artikel.Artikel.Beschreibung2.getArtikelText().Length <= c_max_count_of_characters) Then
@@ -366,7 +366,7 @@ Public Class PrintRangeMaterialliste
             If (g_projekt IsNot Nothing) AndAlso (ModPVscout.getDach(0) IsNot Nothing) AndAlso (ModPVscout.getDach(0).Gestellsystem IsNot Nothing) Then
 
                 ' The hint is skipped for the inverter version and for Velterex mounting systems.
-                If (ModMelvaToLizenz.isWechselrichterVersion() = False) AndAlso Not (TypeOf ModPVscout.getDach(0).Gestellsystem Is PVscout.BaseGestellsystem.Velterex) Then
+                If (ModMelvaToLizenz.isWechselrichterVersion() = False) AndAlso Not (TypeOf ModPVscout.getDach(0).Gestellsystem Is Global.PVscout.BaseGestellsystem.Velterex) Then
                     textHinweis = PrintEngine.getText("")
 
                     ' The hint is printed 2.5 below the footer text line, red in color and gray in

@@ -96,7 +96,7 @@ Namespace Galnelio.PVscout
             Return p_rect
         End Function
 
-        Private Function drucke_Verkabelung_Information(ByVal p_printingArea As RectangleF, ByVal p_pos As Integer, ByVal p_StreckenNummer As Integer, ByVal p_KabelStrecke As PVscout.Artikel.KabelStrecke) As RectangleF
+        Private Function drucke_Verkabelung_Information(ByVal p_printingArea As RectangleF, ByVal p_pos As Integer, ByVal p_StreckenNummer As Integer, ByVal p_KabelStrecke As Global.PVscout.Artikel.KabelStrecke) As RectangleF
             Dim x As Single
             Dim width As Single
             Dim areaWidth As Single

@@ -17,7 +17,7 @@ Namespace Galnelio.PVscout
             Dim ueberschriftHoehe As Single = Drucker.druckeUeberschrift(True, p_printingArea, Drucker.getText("Zusammenfassung.PVGenerator"))
             p_printingArea = verschiebeBereich(p_printingArea, 0, ueberschriftHoehe)
 
-            Dim iModulanzahl As Integer = ModPVscout.g_projekt.getAnzahlModule()
+            Dim iModulanzahl As Integer = Global.ModPVscout.g_projekt.getAnzahlModule()
             p_printingArea = doPrintKeyValueUnit(p_printingArea, Drucker.getText("Zusammenfassung.PVModule") & ":", CStr(iModulanzahl) & " " & Drucker.getText("Einheit.Stueck"), infoWidth, "", 0, False)
 
             Dim mysum As Decimal = 0
