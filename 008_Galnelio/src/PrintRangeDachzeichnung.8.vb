@@ -89,11 +89,11 @@ Partial Public Class PrintRangeDachzeichnung
             abstandMasspfeileSeite = p_offsetFuerMasspfeilUntenUndLinks / (Me.m_anzahlMasspfeileSeite + 1)
 
             'Hauptmaß Höhe rechts neben der Dachzeichnung
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
             ' The extension lines at the top and bottom edges sit 0.25 outside the roof outline
             ' and use zero arrow sizes.
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Down, stift, 0, 0)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Down, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Down, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Down, stift, 0, 0)
             hoeheTextDach = Me.Graphics.MeasureString(pathDach.GetBounds().Height.ToString("0"), schrift).Height
             ' The label is the unscaled height rounded to whole units. It sits left of the
             ' dimension line by 70% of the text height.
@@ -104,9 +104,9 @@ Partial Public Class PrintRangeDachzeichnung
             abstandMasspfeileUnten = p_offsetFuerMasspfeilUntenUndLinks / Me.m_anzahlMasspfeileUnten
 
             'Hauptmaß Breite unterhalb der Dachzeichnung
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Left, New PointF(ursprung.X, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + abstandPfeil, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X + abstandPfeil, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Left, New PointF(ursprung.X, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + abstandPfeil, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X + abstandPfeil, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
             hoeheTextBreite = Me.Graphics.MeasureString(pathDach.GetBounds().Width.ToString("0"), schrift).Height
             Me.printBeschriftungWagrecht(ursprung.X - pathDach.GetBounds().Width * p_faktor, CSng(ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - hoeheTextBreite * kleinererFaktorFuerLinieAnDerGrafikEnddeckeReinExtends), pathDach.GetBounds().Width.ToString("0"), schrift, pathDach.GetBounds().Width * p_faktor, hoeheTextBreite, "")
 
@@ -155,12 +155,12 @@ Partial Public Class PrintRangeDachzeichnung
                     punktUnten.Y = tempY
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(punktOben.X, punktOben.Y + abstandPfeil + zusatzOben), DimensionArrowHeadDirection.Up, New PointF(punktUnten.X, punktUnten.Y - abstandPfeil - zusatzUnten), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktOben.X, punktOben.Y + abstandPfeil + zusatzOben), DimensionArrowHeadDirection.Up, New PointF(punktUnten.X, punktUnten.Y - abstandPfeil - zusatzUnten), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Page X of the last vertical path's left edge, where the top extension line ends.
                 endeLinie = ursprung.X - (breiteDach - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().X * p_faktor)
 
                 If abstandPfeil > 0 Then
-                    Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + abstandMasspfeileSeite * position, punktOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinie, punktOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                    Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + abstandMasspfeileSeite * position, punktOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinie, punktOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
                 End If
 
                 ' The width of the unrounded value sets a minimum label span, so a short section
@@ -195,11 +195,11 @@ Partial Public Class PrintRangeDachzeichnung
                     punktSeiteUnten.Y = tempSeiteY
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y - abstandPfeil), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y - abstandPfeil), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' The extension lines end at the side path's right edge on the page.
                 endeLinieSeite = ursprung.X - (breiteDach - p_DDZ.PfadeSeite(j).GetBounds().Right * p_faktor)
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteUnten.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteUnten.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
                 breiteTextSeite = Me.Graphics.MeasureString((hoeheSeite / p_faktor).ToString("") & "", schrift).Width
                 hoeheTextSeite = Me.Graphics.MeasureString((hoeheSeite / p_faktor).ToString("") & "", schrift).Height
                 Me.printBeschriftungSenkrecht(CSng(ursprung.X + abstandMasspfeileSeite * versatz - hoeheTextSeite * kleinererFaktorFuerLinieAnDerGrafikEnddeckeReinExtends), ursprung.Y - obenSeite, ((punktSeiteUnten.Y - punktSeiteOben.Y) / p_faktor).ToString("0"), schrift, CInt(Math.Max(hoeheSeite, breiteTextSeite)), CInt(abstandMasspfeilKeyMeasurement * 2 + 2), "")
@@ -247,16 +247,16 @@ Partial Public Class PrintRangeDachzeichnung
                     posMasspfeileBgRechts.X = tempX
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - abstandLinks + abstandPfeil + zusatzLinks, posMasspfeileBgLinks.Y), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - abstandRechts, posMasspfeileBgRechts.Y), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgLinks.X - abstandLinks + abstandPfeil + zusatzLinks, posMasspfeileBgLinks.Y), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - abstandRechts, posMasspfeileBgRechts.Y), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Extension lines run from each dimension row up to the top edge of the last
                 ' horizontal path.
                 fussY = ursprung.Y - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().Y * p_faktor
                 ' The extension lines use reihe while the dimension uses position. Both are equal
                 ' only because versatz is 0.
-                Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - zusatzLinks, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgLinks.X - zusatzLinks, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgLinks.X - zusatzLinks, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgLinks.X - zusatzLinks, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
 
                 If abstandPfeil <> 0 Then
-                    Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgRechts.X - 0.3F, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - 0.3F, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
+                    Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgRechts.X - 0.3F, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - 0.3F, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
                 End If
 
                 groesseText = Me.Graphics.MeasureString(((posMasspfeileBgRechts.X - posMasspfeileBgLinks.X) / p_faktor).ToString("") & "", schrift)

@@ -95,6 +95,32 @@ Namespace Galnelio.PVscout
       Return hoehe + 2
     End Function
 
+    ''' <summary>
+    ''' Maßpfeil von p_pt1 nach p_pt2 mit je einer gefüllten Spitze (Breite p_spitzeBreite, Länge
+    ''' p_spitzeLaenge) an beiden Enden, die in die angegebene Richtung zeigt.
+    ''' </summary>
+    Public Sub DrawDimensionArrow(ByVal p_pen As Pen, ByVal p_pt1 As PointF, ByVal p_richtung1 As DimensionArrowHeadDirection, ByVal p_pt2 As PointF, ByVal p_richtung2 As DimensionArrowHeadDirection, ByVal p_penSpitze As Pen, ByVal p_spitzeBreite As Single, ByVal p_spitzeLaenge As Single)
+      Me.doPrintLine(p_pen, p_pt1, p_pt2)
+      Me.doPrintPfeilspitze(p_penSpitze, p_pt1, p_richtung1, p_spitzeBreite, p_spitzeLaenge)
+      Me.doPrintPfeilspitze(p_penSpitze, p_pt2, p_richtung2, p_spitzeBreite, p_spitzeLaenge)
+    End Sub
+
+    Private Sub doPrintPfeilspitze(ByVal p_pen As Pen, ByVal p_spitze As PointF, ByVal p_richtung As DimensionArrowHeadDirection, ByVal p_breite As Single, ByVal p_laenge As Single)
+      Dim dx As Single = 0
+      Dim dy As Single = 0
+      If p_breite <= 0 OrElse p_laenge <= 0 Then Return
+      Select Case p_richtung
+        Case DimensionArrowHeadDirection.Up : dy = 1
+        Case DimensionArrowHeadDirection.Down : dy = -1
+        Case DimensionArrowHeadDirection.Left : dx = 1
+        Case DimensionArrowHeadDirection.Right : dx = -1
+      End Select
+      ' Die Spitze liegt am Punkt, die Grundseite um p_laenge entgegen der Richtung.
+      Dim basis As New PointF(p_spitze.X + dx * p_laenge, p_spitze.Y + dy * p_laenge)
+      Dim punkte() As PointF = {p_spitze, New PointF(basis.X + dy * p_breite / 2, basis.Y + dx * p_breite / 2), New PointF(basis.X - dy * p_breite / 2, basis.Y - dx * p_breite / 2)}
+      Me.doPrintPolyGon(New SolidBrush(p_pen.Color), punkte)
+    End Sub
+
     ' Vorgaben für die Schriftarten im Header oder Footer
     ' alle Variablen können nur einmal initalisiert werden, nach aufruf der init Funktionen
     Private Sub initFonts()
