@@ -266,10 +266,10 @@ Partial Public Class PrintRangeAuslegung
         '-----
         ' die ist unsere Basis und die kann irgendwie verlängert aber nicht verkürzt werden.
         '-----
-        groesseDerFusszeile = Engine.Graphics.MeasureString("", m_FontFusszeileDachhaken)
+        groesseDerFusszeile = PrintEngine.Graphics.MeasureString("", m_FontFusszeileDachhaken)
         fusszeilenTextHeight = groesseDerFusszeile.Height
 
-        fusszeilenText = Engine.getText("")
+        fusszeilenText = PrintEngine.getText("")
 
         '-----
         ' Hinweistext einfügen
@@ -287,22 +287,22 @@ Partial Public Class PrintRangeAuslegung
         ' measured height of 20, the rectangle ends at bottom+15 in the first case and at
         ' bottom-10 in the second.
         If p_InfoBlock Then
-            groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 15
-            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         Else
-            groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 5
-            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         ' Stays 0 unless a hint is drawn.
         hinweisTextHeight = 0
 
         If Not String.IsNullOrEmpty(hinweistext) Then
-            groesseDerFusszeile = Engine.Graphics.MeasureString(hinweistext, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(hinweistext, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             hinweisTextHeight = groesseDerFusszeile.Height + 5
-            Engine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - fusszeilenTextHeight, p_rect.Width, p_rect.Height - fusszeilenTextHeight - hinweisTextHeight)
@@ -388,9 +388,9 @@ Partial Public Class PrintRangeAuslegung
         ' der Grafik Block
         '-----
         If p_verschaltungWieOft > 1 Then
-            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
+            infoBlockDrawHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
         Else
-            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1))
+            infoBlockDrawHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("") & "" & CStr(p_VerschaltungsID + 1))
         End If
 
         p_printingArea = transformRectangleF(p_printingArea, 0, infoBlockDrawHeight)
@@ -400,9 +400,9 @@ Partial Public Class PrintRangeAuslegung
             '-----
             ' der KeyValueBlock
             '-----
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
         End If
 
         ' Leaves a 2-unit gap between the text and the diagram.

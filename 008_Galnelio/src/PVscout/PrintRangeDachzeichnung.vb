@@ -60,8 +60,8 @@ Partial Public Class PrintRangeDachzeichnung
         ' The width is narrowed by one only for the heading and restored afterwards, so the rows
         ' below use the full width. Moving up by 3 closes the gap under the heading.
         p_printingArea.Width -= 1
-        my_kopfHoehe = Me.Engine.doPrintText(True, p_printingArea, Me.Engine.getText("PVGenerator"), FontFatHead)
-        p_printingArea = Me.Engine.moveArea(p_printingArea, 0, my_kopfHoehe)
+        my_kopfHoehe = Me.PrintEngine.doPrintText(True, p_printingArea, Me.PrintEngine.getText("PVGenerator"), FontFatHead)
+        p_printingArea = Me.PrintEngine.moveArea(p_printingArea, 0, my_kopfHoehe)
         p_printingArea.Y -= 3
         p_printingArea.Width += 1
 
@@ -74,19 +74,19 @@ Partial Public Class PrintRangeDachzeichnung
         End If
 
         'Module
-        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Modulanzahl") & ":", FontStandard, CStr(p_DDZ.Modulanzahl), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
-        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Modultyp") & ":", FontStandard, p_DDZ.Modul.Hersteller & " " & p_DDZ.Modul.Typ, my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
-        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("ZahlStandreihen") & ":", FontStandard, CStr(p_DDZ.getAnzahlReihen(True)) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Modulanzahl") & ":", FontStandard, CStr(p_DDZ.Modulanzahl), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Modultyp") & ":", FontStandard, p_DDZ.Modul.Hersteller & " " & p_DDZ.Modul.Typ, my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("ZahlStandreihen") & ":", FontStandard, CStr(p_DDZ.getAnzahlReihen(True)) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
 
         'Gestelle
         If p_DDZ.Gestell IsNot Nothing AndAlso p_DDZ.Gestell.Menge > 0D Then
             ' The rack count rows appear only when a rack exists with a quantity above 0.
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("AnzahlGestelle") & ":", FontStandard, CStr(p_DDZ.AnzahlGestelle) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("MengeGestell") & ":", FontStandard, CStr(p_DDZ.Gestell.Menge) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("AnzahlGestelle") & ":", FontStandard, CStr(p_DDZ.AnzahlGestelle) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("MengeGestell") & ":", FontStandard, CStr(p_DDZ.Gestell.Menge) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
         End If
-        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Modultischplatten") & ":", FontStandard, CStr(p_DDZ.AnzahlModultische) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Modultischplatten") & ":", FontStandard, CStr(p_DDZ.AnzahlModultische) & " Stk.", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
         ' CStr applies no rounding and uses the current culture's number format.
-        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Generatorleistung") & ":", FontStandard, CStr(my_leistung_kWp) & ModPrintingHelper.getTranslation(" kWp"), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+        p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Generatorleistung") & ":", FontStandard, CStr(my_leistung_kWp) & ModPrintingHelper.getTranslation(" kWp"), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
 
         ' The short printout ends after the module data, so loads and rails are left out.
         If ModPVscout.istKurzausdruck() Then
@@ -98,8 +98,8 @@ Partial Public Class PrintRangeDachzeichnung
         ' DatenDachzeichnung, or CType throws.
         If TypeOf CType(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition Is Global.PVscout.BaseGestellsystem.Velterex AndAlso Global.ModPVscout.g_projekt.VelterexBallastBerechnet Then
             'Velterex
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexFlaeche") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexFlaechenlast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
-            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("VelterexBallast") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexBallast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("VelterexFlaeche") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexFlaechenlast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("VelterexBallast") & ":", FontStandard, CStr(Global.ModPVscout.g_projekt.VelterexBallast), my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
         Else
             ' Item1 is the ground snow load and Item2 the wind load, both in kN/m². Both are read
             ' below when a zone is set.
@@ -117,10 +117,10 @@ Partial Public Class PrintRangeDachzeichnung
             'Schneelast
             If Global.ModPVscout.g_projekt.Schneelastzone IsNot Nothing Then
                 ' The zone name and the load rounded to two decimals share one value column.
-                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeLastzone") & ":", FontStandard, Global.ModPVscout.g_projekt.Schneelastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item1, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("SchneeLastzone") & ":", FontStandard, Global.ModPVscout.g_projekt.Schneelastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item1, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
             Else
                 ' Without a snow zone the label still appears, with an empty value.
-                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeLast") & ":", FontStandard, String.Empty, my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("SchneeLast") & ":", FontStandard, String.Empty, my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
             End If
 
             'Dachlast
@@ -130,7 +130,7 @@ Partial Public Class PrintRangeDachzeichnung
                     If my_dach IsNot Nothing Then
                         my_lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(my_ci, my_standort, my_dach, True, False)
                         If my_lastberechnung IsNot Nothing Then
-                            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchneeWindLast") & ":", FontStandard, CStr(Math.Round(my_lastberechnung.Gesamtlast_kN_pro_m2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                            p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("SchneeWindLast") & ":", FontStandard, CStr(Math.Round(my_lastberechnung.Gesamtlast_kN_pro_m2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
                         End If
                     End If
                 End If
@@ -139,7 +139,7 @@ Partial Public Class PrintRangeDachzeichnung
             'Windlast
             If Global.ModPVscout.g_projekt.Windlastzone IsNot Nothing Then
                 ' Without a wind zone, no wind row is printed at all.
-                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Windlast") & ":", FontStandard, Global.ModPVscout.g_projekt.Windlastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
+                p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Windlast") & ":", FontStandard, Global.ModPVscout.g_projekt.Windlastzone.Bezeichnung & " / " & CStr(Math.Round(my_auflast.Item2, 2)) & " kN/m²", my_spaltenbreite, FontFat, "", 0, Nothing, False, False)
             End If
         End If
 
@@ -345,19 +345,19 @@ Partial Public Class PrintRangeDachzeichnung
                 ' With length 1 configured, side and cross rail totals get separate rows. Without
                 ' it, only the cross rail total is printed, under the plain rail length label.
                 If TryCast(TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition, Global.PVscout.BaseGestellsystem.Obrotor).Schienenlaenge1_m > 0 Then
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Schienenlaenge") & ":", FontStandard, CStr(my_summeLaenge) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Querschienenlaenge") & ":", FontStandard, CStr(my_summeQuer) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Schienenlaenge") & ":", FontStandard, CStr(my_summeLaenge) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Querschienenlaenge") & ":", FontStandard, CStr(my_summeQuer) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 Else
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("Schienenlaenge") & ":", FontStandard, CStr(my_summeQuer) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("Schienenlaenge") & ":", FontStandard, CStr(my_summeQuer) & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 End If
 
                 ' Piece count rows appear only when the count is positive. The stock length fills
                 ' the {0} placeholder of the translated label, with two decimals.
                 If my_anzahlLaenge1 > 0 Then
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, String.Format(Me.Engine.getText("SchienenAnzahl1"), my_laenge1.ToString("0.00")), FontStandard, my_anzahlLaenge1.ToString(), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText("SchienenAnzahl1"), my_laenge1.ToString("0.00")), FontStandard, my_anzahlLaenge1.ToString(), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 End If
                 If my_anzahlLaenge2 > 0 Then
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, String.Format(Me.Engine.getText("SchienenAnzahl2"), my_laenge2.ToString("0.00")), FontStandard, my_anzahlLaenge2.ToString(), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText("SchienenAnzahl2"), my_laenge2.ToString("0.00")), FontStandard, my_anzahlLaenge2.ToString(), my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 End If
             End If
         End If
@@ -389,7 +389,7 @@ Partial Public Class PrintRangeDachzeichnung
                 Next
                 ' No row is printed when no module has uplift rails.
                 If my_summeAbheben > 0 Then
-                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.Engine.getText("SchienenlaengeAbhebesicherung") & ":", FontStandard, my_summeAbheben.ToString("0.00") & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
+                    p_printingArea = CType(Me.Engine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("SchienenlaengeAbhebesicherung") & ":", FontStandard, my_summeAbheben.ToString("0.00") & " m", my_spaltenbreite, FontStandard, "", 0, Nothing, False, False)
                 End If
             End If
         End If

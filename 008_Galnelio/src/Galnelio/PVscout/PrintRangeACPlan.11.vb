@@ -97,13 +97,13 @@ Partial Public Class PrintRangeACPlan
         Dim w As Single
         w = p_width
         Dim levelStrSize As SizeF
-        levelStrSize = m_graphics.MeasureString(text, m_fontArial12Bold)
+        levelStrSize = PrintEngine.MeasureString(text, m_fontArial12Bold)
         p_heigt = levelStrSize.Height
         p_heigt += Me.HeaderAdditionHeight(2)
         ' Rectangle takes integers, so the Single position, width and height are rounded here. The
         ' grey box and the text box both use these rounded values.
         r = New Rectangle(p_position.X, p_position.Y, w, p_heigt)
-        m_graphics.FillRectangle(m_brushGrau, r)
+        PrintEngine.doPrintRectangle(m_brushGrau, r)
 
         Write(text, m_fontArial12Bold, New Pen(New SolidBrush(Color.Black)).Color, r, Alignment.LinksMitte, newLine)
         ' This replaces the advance Write made, so the cursor always ends 0.8 below the grey box,
@@ -147,7 +147,7 @@ Partial Public Class PrintRangeACPlan
         ' Right-aligns by moving the value's start left by its measured width. For example,
         ' xPosition2 150 with a value 12 wide starts at 138 and ends at 150.
         If alignment2 = Alignment.RechtsMitte Then
-            xPosition2 -= m_graphics.MeasureString(value, m_fontArial10Regular).Width
+            xPosition2 -= PrintEngine.MeasureString(value, m_fontArial10Regular).Width
         End If
         WriteKeyValueLine(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, p_newline)
     End Sub
@@ -201,15 +201,15 @@ Partial Public Class PrintRangeACPlan
     ''' </summary>
     Private Sub Write(ByVal text As String, ByVal x As Single, ByVal y As Single, ByVal font As Font,
                           ByVal alignment As Alignment)
-        Write(text, font, Color.Black, x, y, m_graphics.MeasureString(text, font).Width, m_graphics.MeasureString(text, font).Height, alignment)
+        Write(text, font, Color.Black, x, y, PrintEngine.MeasureString(text, font).Width, PrintEngine.MeasureString(text, font).Height, alignment)
     End Sub
     Private Sub Write(ByVal text As String, ByVal x As Single, ByVal y As Single, ByVal font As Font)
-        Write(text, font, Color.Black, x, y, m_graphics.MeasureString(text, font).Width, m_graphics.MeasureString(text, font).Height, Alignment.LinksMitte)
+        Write(text, font, Color.Black, x, y, PrintEngine.MeasureString(text, font).Width, PrintEngine.MeasureString(text, font).Height, Alignment.LinksMitte)
     End Sub
 
     Private Sub Write(ByVal text As String, ByVal font As Font,
                            ByVal x As Single, ByVal y As Single)
-        Write(text, font, Color.Black, x, y, m_graphics.MeasureString(text, font).Width, m_graphics.MeasureString(text, font).Height, Alignment.LinksMitte)
+        Write(text, font, Color.Black, x, y, PrintEngine.MeasureString(text, font).Width, PrintEngine.MeasureString(text, font).Height, Alignment.LinksMitte)
     End Sub
 
     Private Sub Write(ByVal text As String, ByVal font As Font, ByVal color As Color, ByVal x As Single, ByVal y As Single,
@@ -260,14 +260,14 @@ Partial Public Class PrintRangeACPlan
                 format.Alignment = StringAlignment.Far
                 format.LineAlignment = StringAlignment.Far
         End Select
-        m_graphics.DrawString(text, font, New SolidBrush(color), rect, format)
+        PrintEngine.doPrintText(text, font, New SolidBrush(color), rect, format)
         ' The cursor advances by the larger of the box height and the measured text height. For
         ' example, a box 5 high with text 4.2 high adds 5, and a box 3 high adds 4.2.
         If newLine Then
-            If rect.Height > m_graphics.MeasureString(text, font).Height Then
+            If rect.Height > PrintEngine.MeasureString(text, font).Height Then
                 m_CursorY += rect.Height
             Else
-                m_CursorY += m_graphics.MeasureString(text, font).Height
+                m_CursorY += PrintEngine.MeasureString(text, font).Height
             End If
         End If
     End Sub
@@ -278,7 +278,7 @@ Partial Public Class PrintRangeACPlan
     Private Sub WriteText(ByVal text As String, ByVal alignment As Alignment, ByVal font As Font, ByVal newLine As Boolean)
         Dim diffY As Single
         Dim stringSize As SizeF
-        stringSize = m_graphics.MeasureString(text, font)
+        stringSize = PrintEngine.MeasureString(text, font)
         diffY = stringSize.Height
         ' The box spans the printable width between the margins (for example 210 − 20 − 15 = 175).
         ' Its height is one measured text line, so with newLine the cursor moves down exactly that

@@ -52,19 +52,19 @@ Partial Public Class PrintRangeACPlan
             PrintEngine.MyGraphic.FillRegion(p_brushPfeilGefuellt, New Region(myGraphicPath))
         Else
             'drucke Pfeilspitzenumriss
-            PrintEngine.drucke_Strich(p_penPfeilRand, pktHC1, pktHC2)
-            PrintEngine.drucke_Strich(p_penPfeilRand, pktHC3, pktHC2)
+            PrintEngine.doPrintLine(p_penPfeilRand, pktHC1, pktHC2)
+            PrintEngine.doPrintLine(p_penPfeilRand, pktHC3, pktHC2)
         End If
 
         ' draw line Base
-        PrintEngine.drucke_Strich(p_penPfeilRand, pktHC2, New PointF(0, 0))
+        PrintEngine.doPrintLine(p_penPfeilRand, pktHC2, New PointF(0, 0))
 
         If p_FehlerstromSchutzschlaterZeichen Then
 
             ' The residual-current mark is a bar 1 unit beyond the apex, 2 widths long, with a
             ' stroke of 2 widths pointing outward.
-            PrintEngine.drucke_Strich(p_penPfeilRand, pktHC2.X - 1, pktHC2.Y - p_spitzenBreite, pktHC2.X - 1, pktHC2.Y + p_spitzenBreite)
-            PrintEngine.drucke_Strich(p_penPfeilRand, pktHC2.X - 1, pktHC2.Y, pktHC2.X - p_spitzenBreite * 2 - 1, pktHC2.Y)
+            PrintEngine.doPrintLine(p_penPfeilRand, pktHC2.X - 1, pktHC2.Y - p_spitzenBreite, pktHC2.X - 1, pktHC2.Y + p_spitzenBreite)
+            PrintEngine.doPrintLine(p_penPfeilRand, pktHC2.X - 1, pktHC2.Y, pktHC2.X - p_spitzenBreite * 2 - 1, pktHC2.Y)
 
         End If
 
@@ -73,11 +73,11 @@ Partial Public Class PrintRangeACPlan
             ' the steps run between y 20 and y 30, from x -10 to -30.
             mydurchmesser_FlCh_wand = p_StrichLaengeInklSpitze / 3
 
-            PrintEngine.drucke_Strich(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, 0, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
-            PrintEngine.drucke_Strich(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
-            PrintEngine.drucke_Strich(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand)
-            PrintEngine.drucke_Strich(p_penPfeilRand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand)
-            PrintEngine.drucke_Strich(p_penPfeilRand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 3, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
+            PrintEngine.doPrintLine(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, 0, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
+            PrintEngine.doPrintLine(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
+            PrintEngine.doPrintLine(p_penPfeilRand, -mydurchmesser_FlCh_wand, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand)
+            PrintEngine.doPrintLine(p_penPfeilRand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand + mydurchmesser_FlCh_wand)
+            PrintEngine.doPrintLine(p_penPfeilRand, -mydurchmesser_FlCh_wand * 2, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand, -mydurchmesser_FlCh_wand * 3, p_StrichLaengeInklSpitze - mydurchmesser_FlCh_wand)
         End If
 
         ' Undo the rotation and then the translation, in reverse order, so that later drawing on

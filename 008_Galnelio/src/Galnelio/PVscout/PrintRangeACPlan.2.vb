@@ -21,10 +21,10 @@ Partial Public Class PrintRangeACPlan
         Dim p_Brush As Brush = m_Druck_ACAnschlussplan_Brush
 
         'Einleitung
-        Dim vSizeF As SizeF = Me.Engine.MeasureString(My.Resources.DruckInfoBox, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+        Dim vSizeF As SizeF = Me.PrintEngine.MeasureString(My.Resources.DruckInfoBox, m_Druck_ACAnschlussplan_Beschriftung_Klein)
         Dim h_Klein As Single = vSizeF.Height
 
-        vSizeF = Me.Engine.MeasureString(My.Resources.DruckInfoBox, m_Druck_ACAnschlussplan_Beschriftung_Gross)
+        vSizeF = Me.PrintEngine.MeasureString(My.Resources.DruckInfoBox, m_Druck_ACAnschlussplan_Beschriftung_Gross)
         Dim h_Gross As Single = vSizeF.Height
 
         Dim x_AbstandLinks As Single = 1.0F
@@ -38,58 +38,58 @@ Partial Public Class PrintRangeACPlan
         m_CursorY += m_Druck_Deckblatt_TitelRahmen_Platz
 
         'Zeichnen der ÜBERSCHRIFT
-        Me.druckeTabellenKopf(CStr(Me.Engine.GetText("DruckACPlanTitel")), False, False, True)
+        Me.druckeTabellenKopf(CStr(Me.PrintEngine.GetText("DruckACPlanTitel")), False, False, True)
 
-        vSizeF = Me.Engine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+        vSizeF = Me.PrintEngine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
         Dim w_Wert As Single = vSizeF.Width
 
         'Zeichnen der Projektdaten
-        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_WR_Ankaufspreis / 1000D), 2, Me.Engine.GetText("_Euro")))
+        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_WR_Ankaufspreis / 1000D), 2, Me.PrintEngine.GetText("_Euro")))
         If Not m_Projekt.Dachdatenset.Preise_berechnet Then
             vString = String.Empty
         End If
 
-        Me.WriteKeyValueLine(CStr(Me.Engine.GetText("DruckWRUeberdimensionierung")), 275.0F, vString, Alignment.RechtsMitte, True)
-        Me.WriteKeyValueLine(CStr(Me.Engine.GetText("DruckWRUeberdimensionierung")), 275.0F, "-", Alignment.RechtsMitte, True)
+        Me.WriteKeyValueLine(CStr(Me.PrintEngine.GetText("DruckWRUeberdimensionierung")), 275.0F, vString, Alignment.RechtsMitte, True)
+        Me.WriteKeyValueLine(CStr(Me.PrintEngine.GetText("DruckWRUeberdimensionierung")), 275.0F, "-", Alignment.RechtsMitte, True)
 
-        Me.Engine.doPrintText(Me.Engine.GetText("DruckInfoBox"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_x_pos_IB + x_AbstandLinks), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckInfoBox"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_x_pos_IB + x_AbstandLinks), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
-        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_WR_Preis / 1000D), 2, Me.Engine.GetText("_Euro")))
+        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_WR_Preis / 1000D), 2, Me.PrintEngine.GetText("_Euro")))
         If Not m_Projekt.Dachdatenset.Preise_berechnet Then
             vString = String.Empty
         End If
 
-        vSizeF = Me.Engine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+        vSizeF = Me.PrintEngine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
         w_Wert = vSizeF.Width
 
         ' Values are right-aligned by hand: x = paper width - right margin - measured text width -
         ' 10. For example, 210 - 15 - 20 - 10 = 165, so the text ends 10 units inside the margin.
         ' CInt rounds x to whole units.
-        Me.Engine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
-        Me.Engine.doPrintText(Me.Engine.GetText("DruckLK"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckLK"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
-        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_Netto / 1000D), 2, Me.Engine.GetText("_Euro")))
+        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_Netto / 1000D), 2, Me.PrintEngine.GetText("_Euro")))
         If Not m_Projekt.Dachdatenset.Preise_berechnet Then
             vString = String.Empty
         End If
 
-        vSizeF = Me.Engine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+        vSizeF = Me.PrintEngine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
         w_Wert = vSizeF.Width
 
-        Me.Engine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
-        Me.Engine.doPrintText(Me.Engine.GetText("DruckACPlanSumme"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckACPlanSumme"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
-        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_Brutto / 1000D), 2, Me.Engine.GetText("_Euro")))
+        vString = CStr(KuerzeZahl(Me.RundeWert(m_Projekt.Dachdatenset.Summe_Brutto / 1000D), 2, Me.PrintEngine.GetText("_Euro")))
         If Not m_Projekt.Dachdatenset.Preise_berechnet Then
             vString = String.Empty
         End If
 
-        vSizeF = Me.Engine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+        vSizeF = Me.PrintEngine.MeasureString(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein)
         w_Wert = vSizeF.Width
 
-        Me.Engine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        Me.PrintEngine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
     End Sub
 
@@ -139,7 +139,7 @@ Partial Public Class PrintRangeACPlan
         Format.Alignment = StringAlignment.Center
         Format.LineAlignment = StringAlignment.Center
 
-        Me.druckeTabellenKopf(CStr(Me.Engine.GetText("DruckACAnschlussplan")), TitelRahmen.Width, New PointF(TitelRahmen.X, TitelRahmen.Y), TitelRahmen.Y <> 0)
+        Me.druckeTabellenKopf(CStr(Me.PrintEngine.GetText("DruckACAnschlussplan")), TitelRahmen.Width, New PointF(TitelRahmen.X, TitelRahmen.Y), TitelRahmen.Y <> 0)
 
         ' Re-reads m_CursorY so everything below follows the cursor as it stands after the
         ' heading.
@@ -156,9 +156,9 @@ Partial Public Class PrintRangeACPlan
         ' - 12 = 48, width CInt(14.17) = 14.
         _Zelle1 = New Rectangle(CInt(x_Mitte), CInt(TitelRahmen.Y + TitelRahmen.Height / 10), CInt(SpaltenBreite), CInt(SpaltenStartY - 2 * TitelRahmen.Height / 10))
 
-        Me.Engine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, _Zelle1)
-        Me.Engine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, x_Mitte, _Zelle1.Y, CSng(SpaltenBreite), CSng(SpaltenStartY / 12))
-        Me.Engine.doPrintText(Me.Engine.GetText("DruckTitelTyp"), m_Druck_ACAnschlussplan_Beschriftung_Gross, m_Druck_ACAnschlussplan_Brush, _Zelle1, Format)
+        Me.PrintEngine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, _Zelle1)
+        Me.PrintEngine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, x_Mitte, _Zelle1.Y, CSng(SpaltenBreite), CSng(SpaltenStartY / 12))
+        Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckTitelTyp"), m_Druck_ACAnschlussplan_Beschriftung_Gross, m_Druck_ACAnschlussplan_Brush, _Zelle1, Format)
 
         'Zeichnen Pfeil 'Zähler'
         druckPfeilACAnschlussplanzaehler(x_Pfeil, CSng(_Zelle1.Y + SpaltenStartY / 12 / 2), PfeilBreite, CSng(SpaltenStartY / 12), CSng(SpaltenBreite / 5), False)
@@ -222,11 +222,11 @@ Partial Public Class PrintRangeACPlan
             _Zelle2 = New Rectangle(CInt(x_Mitte + X_Versatz), CInt(TitelRahmen.Y + TitelRahmen.Height / 10), CInt(SpaltenBreite), CInt(SpaltenStartY - 2 * TitelRahmen.Height / 10))
 
             ' Filled white first so lines drawn earlier do not show through the cell.
-            Me.Engine.Graphics.FillRectangle(Brushes.White, _Zelle2)
-            Me.Engine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, _Zelle2)
+            Me.PrintEngine.Graphics.FillRectangle(Brushes.White, _Zelle2)
+            Me.PrintEngine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, _Zelle2)
             ' _Zelle1.Y equals _Zelle2.Y, so both top strips line up.
-            Me.Engine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, x_Mitte + X_Versatz, _Zelle1.Y, CSng(SpaltenBreite), CSng(SpaltenStartY / 12))
-            Me.Engine.Graphics.DrawString(CStr(Me.Engine.GetText("DruckTitelTyp")), m_Druck_ACAnschlussplan_Beschriftung_Gross, m_Druck_ACAnschlussplan_Brush, _Zelle2, Format)
+            Me.PrintEngine.doPrintRectangle(m_Druck_ACAnschlussplan_Pen, x_Mitte + X_Versatz, _Zelle1.Y, CSng(SpaltenBreite), CSng(SpaltenStartY / 12))
+            Me.PrintEngine.Graphics.DrawString(CStr(Me.PrintEngine.GetText("DruckTitelTyp")), m_Druck_ACAnschlussplan_Beschriftung_Gross, m_Druck_ACAnschlussplan_Brush, _Zelle2, Format)
 
             druckPfeilACAnschlussplanzaehler(x_Pfeil + X_Versatz, CSng(_Zelle2.Y + SpaltenStartY / 12 / 2), PfeilBreite, CSng(SpaltenStartY / 12), CSng(SpaltenBreite / 5), Not m_Projekt.Ertragsdaten.Eigenverbrauch.Menge = 0D)
 

@@ -32,10 +32,10 @@ Namespace Galnelio.PVscout
 			Dim widthIndented As Object
 			Dim offsetX As Object
 
-			druckeTabellenKopf(Me.Drucker.GetText(""), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
+			druckeTabellenKopf(PrintEngine.GetText(""), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
 			x = p_rect.X
 			xEingerueckt = p_rect.X + Me.ConvertMM(2.0F)
-			mySize = Me.Drucker.MeasureString("", m_fontArial10Regular)
+			mySize = PrintEngine.MeasureString("", m_fontArial10Regular)
 			rowHeight = mySize.Height
 			' Columns split the width 5/8 label, 2/8 value, 1/8 unit. For example, 160 units gives
 			' 100, 40 and 20. Fuse values span value plus unit, which is 3/8.
@@ -46,9 +46,9 @@ Namespace Galnelio.PVscout
 			'Unterverteilungen und Wechselrichter
 			If DirectCast(m_Projekt.Ts, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem IsNot Nothing Then
 				' Label and value share m_CursorY. Only the last cell of each row passes True.
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 				druckeTabellenText(CStr(DirectCast(m_Projekt.Ts, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem.Count), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented), rowHeight, Alignment.RechtsMitte, True)
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 				druckeTabellenText(CStr(m_Projekt.Ts.AlleWechselrichter.Length), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented), rowHeight, Alignment.RechtsMitte, True)
 			End If
 
@@ -63,7 +63,7 @@ Namespace Galnelio.PVscout
 			' here. Or is not short-circuiting, so both conditions are always evaluated.
 			If Not (m_Projekt.Ts.AnzahlVerbraucher > 1 Or m_Projekt.Ts.Netzform > 0) AndAlso m_Projekt.Ts.Lastfall = 0 Then
 				arrData = New String(5) {}
-				arrData(0) = Me.Drucker.GetText("")
+				arrData(0) = PrintEngine.GetText("")
 				arrData(1) = ""
 				arrData(2) = DirectCast(m_Projekt.Ts, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem(0).Wechselrichter.AnzahlPhasen.ToString()
 				arrData(3) = ""
@@ -80,12 +80,12 @@ Namespace Galnelio.PVscout
 			' This row is printed only when inverter power is positive and Absicherungstyp is
 			' KEINESICHERUNG.
 			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Wechselrichterleistung(-1) > 0D AndAlso m_Projekt.Ts.Nvp.Absicherungstyp = Sicherungstyp.KEINESICHERUNG Then
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 				druckeTabellenText(absicherungText, m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented + offsetX), rowHeight, Alignment.LinksMitte, True)
 			End If
 
 			'Vorsicherung
-			vorsicherungText = Me.Drucker.GetText("") & "" & m_Projekt.Ts.Nvp.Vorsicherung.ToString() & ""
+			vorsicherungText = PrintEngine.GetText("") & "" & m_Projekt.Ts.Nvp.Vorsicherung.ToString() & ""
 			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Nvp IsNot Nothing Then
 				If m_Projekt.Ts.Nvp.Vorsicherung <= 0D OrElse m_Projekt.Ts.Nvp.Vorsicherungstyp = Sicherungstyp.KEINESICHERUNG Then
 					vorsicherungText = String.Empty
@@ -99,15 +99,15 @@ Namespace Galnelio.PVscout
 			' KEINESICHERUNG or Vorsicherung <= 0. Note that Vorsicherung uses > but Absicherung
 			' uses >=.
 			If m_Projekt.Ts.Nvp.Vorsicherung > 250D Or m_Projekt.Ts.Nvp.Absicherung >= 250D Then
-				If absicherungText <> Me.Drucker.GetText("") & "" Then
-					vorsicherungText = Me.Drucker.GetText("") & ""
+				If absicherungText <> PrintEngine.GetText("") & "" Then
+					vorsicherungText = PrintEngine.GetText("") & ""
 				Else
-					vorsicherungText = Me.Drucker.GetText("") & ""
+					vorsicherungText = PrintEngine.GetText("") & ""
 				End If
 				arrData = New String(5) {}
 				arrData(0) = vorsicherungText
 				arrData(1) = ""
-				arrData(2) = Me.Drucker.GetText("")
+				arrData(2) = PrintEngine.GetText("")
 				arrData(3) = ""
 				arrData(4) = CDec(m_Projekt.Ts.Einspeiseleistung).ToString()
 				arrData(5) = ""
@@ -121,19 +121,19 @@ Namespace Galnelio.PVscout
 
 			' The row is omitted entirely when the text ended up empty.
 			If Not String.IsNullOrEmpty(vorsicherungText) Then
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 				druckeTabellenText(vorsicherungText, m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented + offsetX), rowHeight, Alignment.LinksMitte, True)
 			End If
 
 			'Netzspannung
-			druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+			druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 			' Grid voltage is printed as a fixed 230, independent of the project.
 			druckeTabellenText(CStr(230), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented), rowHeight, Alignment.RechtsMitte, False)
-			druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, CSng(x + labelWidth + widthIndented), m_CursorY, CSng(offsetX), rowHeight, Alignment.LinksMitte, True)
+			druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, CSng(x + labelWidth + widthIndented), m_CursorY, CSng(offsetX), rowHeight, Alignment.LinksMitte, True)
 
 			If m_stueckliste IsNot Nothing Then
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
-				druckeTabellenText(Me.Drucker.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, CSng(x + labelWidth + widthIndented), m_CursorY, CSng(offsetX), rowHeight, Alignment.LinksMitte, True)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
+				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, CSng(x + labelWidth + widthIndented), m_CursorY, CSng(offsetX), rowHeight, Alignment.LinksMitte, True)
 			End If
 		End Sub
 

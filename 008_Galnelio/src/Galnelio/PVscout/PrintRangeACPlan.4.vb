@@ -23,7 +23,7 @@ Partial Public Class PrintRangeACPlan
         Dim l_Schleife As Integer
         Dim l_i As Integer
 
-        druckeTabellenKopf(m_PrintEngine.getString("AnzahlUnterverteilungen"), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
+        druckeTabellenKopf(m_PrintEngine.getText("AnzahlUnterverteilungen"), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
 
         'Position und Weite der einzelnen Spalten
         Dim l_x_posBeschriftung As Single = p_rect.X
@@ -36,7 +36,7 @@ Partial Public Class PrintRangeACPlan
         Dim l_x_posVerbindung As Single = p_rect.Width * 5 / 8
         Dim l_x_posAnzahl As Object = p_rect.Width * 2 / 8
         Dim l_breiteEinheit As Object = p_rect.Width / 8
-        l_beschriftung = m_PrintEngine.getString("")
+        l_beschriftung = m_PrintEngine.getText("")
 
         l_listeUV = Nothing
         ' The cast throws InvalidCastException if AnschlussPlan is not an ACAnschlussPlan.
@@ -56,26 +56,26 @@ Partial Public Class PrintRangeACPlan
                         If m_Projekt.AnschlussPlan.Unterverteilungen(l_Schleife) = l_listeUV(l_i).TypIndex Then
 
                             'Type erkannt -> Ausgabe
-                            druckeText(m_PrintEngine.getString("") & "" & CStr(l_i + 1) & "" & l_beschriftung & "" & CStr(l_listeUV(l_i).TypIndex + 1) & "" & m_PrintEngine.getString("") & "", m_fontArial10Bold, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(m_PrintEngine.getText("") & "" & CStr(l_i + 1) & "" & l_beschriftung & "" & CStr(l_listeUV(l_i).TypIndex + 1) & "" & m_PrintEngine.getText("") & "", m_fontArial10Bold, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Anzahl.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Leistung.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
                             'Verbindung
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(ItemUnterverteilung.getVerbindungstext(l_listeUV(l_i).Verbindungen), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl + l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Typ.Name, m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl + l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Nennstrom.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getString(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
                             neueZeile(0)
                         End If

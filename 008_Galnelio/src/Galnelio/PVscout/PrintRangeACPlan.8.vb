@@ -18,13 +18,13 @@ Partial Public Class PrintRangeACPlan
         Dim textgroesse As SizeF
         Dim rektangel As RectangleF
 
-        text = CStr(Me.Print.getTranslation(""))
+        text = CStr(PrintEngine.getText(""))
         textgroesse = Me.Print.Graphics.MeasureString(text, Me.m_fontArial6Regular)
         stringhoehe = textgroesse.Height
         ' The footer sits flush with the bottom edge of the region and is exactly one measured
         ' text line high.
         rektangel = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, stringhoehe)
-        Me.Print.DrawString(text, Me.m_fontArial6Regular, rektangel, Alignment.Left)
+        PrintEngine.doPrintText(text, Me.m_fontArial6Regular, rektangel, Alignment.Left)
         ' The returned rectangle starts at the top of the footer text, and its height is the old
         ' height minus the footer height.
         Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, p_rect.Height - stringhoehe)
@@ -35,13 +35,13 @@ Partial Public Class PrintRangeACPlan
 
         ' The line runs from 7 units past the label to the right edge minus the label width. Both
         ' ends get a bundle mark a quarter of the line spacing high.
-        Me.Print.DrawLine(p_pen, p_rect.X + 7 + p_stringlaenge, p_randOben + p_index * p_linenabstand, p_rect.X + p_rect.Width - p_stringlaenge, p_randOben + p_index * p_linenabstand)
+        PrintEngine.doPrintLine(p_pen, p_rect.X + 7 + p_stringlaenge, p_randOben + p_index * p_linenabstand, p_rect.X + p_rect.Width - p_stringlaenge, p_randOben + p_index * p_linenabstand)
         punkt = New PointF(p_rect.X + 7 + p_stringlaenge, p_randOben + p_index * p_linenabstand)
         Me.zeichneLeitungabkuerzung(punkt, p_linenabstand / 4)
         punkt = New PointF(p_rect.X + p_rect.Width - p_stringlaenge, p_randOben + p_index * p_linenabstand)
         Me.zeichneLeitungabkuerzung(punkt, p_linenabstand / 4)
 
-        Me.Print.DrawLine(p_pen, p_beschriftungRect.X + p_beschriftungRect.Width, p_randOben + p_index * p_linenabstand, p_beschriftungRect.X + p_beschriftungRect.Width + p_linewidth, p_randOben + p_index * p_linenabstand)
+        PrintEngine.doPrintLine(p_pen, p_beschriftungRect.X + p_beschriftungRect.Width, p_randOben + p_index * p_linenabstand, p_beschriftungRect.X + p_beschriftungRect.Width + p_linewidth, p_randOben + p_index * p_linenabstand)
         punkt = New PointF(p_beschriftungRect.X + p_beschriftungRect.Width + p_linewidth, p_randOben + p_index * p_linenabstand)
         Me.zeichneLeitungabkuerzung(punkt, p_linenabstand / 4)
     End Sub
@@ -55,9 +55,9 @@ Partial Public Class PrintRangeACPlan
 
         ' The slanted stroke spans a third of the line spacing above and below the line. The 1×1
         ' square marks its upper end.
-        Me.Print.DrawLine(p_pen, xPos - 0.5, p_randOben + p_index * p_linenabstand + p_linenabstand / 3, xPos + 0.5, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
+        PrintEngine.doPrintLine(p_pen, xPos - 0.5, p_randOben + p_index * p_linenabstand + p_linenabstand / 3, xPos + 0.5, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
 
-        Me.Print.FillRectangle(p_brush, xPos, p_randOben + p_index * p_linenabstand - 0.5 - (p_linenabstand / 3), 1, 1)
+        PrintEngine.doPrintRectangle(p_brush, xPos, p_randOben + p_index * p_linenabstand - 0.5 - (p_linenabstand / 3), 1, 1)
 
     End Sub
 
@@ -67,10 +67,10 @@ Partial Public Class PrintRangeACPlan
 
         xPos = p_rect.X + p_stringlaenge + ((p_rect.X + p_rect.Width - p_stringlaenge) / 25)
 
-        Me.Print.DrawLine(p_pen, xPos - 0.5, p_randOben + p_index * p_linenabstand + p_linenabstand / 3, xPos + 0.5, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
+        PrintEngine.doPrintLine(p_pen, xPos - 0.5, p_randOben + p_index * p_linenabstand + p_linenabstand / 3, xPos + 0.5, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
         ' The PE mark adds a horizontal bar across the upper end, one third of the line spacing
         ' wide.
-        Me.Print.DrawLine(p_pen, xPos + 0.5 - p_linenabstand / 6, p_randOben + p_index * p_linenabstand - p_linenabstand / 3, xPos + 0.5 + p_linenabstand / 6, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
+        PrintEngine.doPrintLine(p_pen, xPos + 0.5 - p_linenabstand / 6, p_randOben + p_index * p_linenabstand - p_linenabstand / 3, xPos + 0.5 + p_linenabstand / 6, p_randOben + p_index * p_linenabstand - p_linenabstand / 3)
 
     End Sub
 
@@ -89,7 +89,7 @@ Partial Public Class PrintRangeACPlan
         punkte(2) = New PointF(p_pts.X, p_pts.Y)
         punkte(3) = New PointF(p_pts.X + (p_height / 2), p_pts.Y + (p_height / 2))
         punkte(4) = New PointF(p_pts.X, p_pts.Y + p_height)
-        Me.Print.DrawLines(Me.m_Druck_ACAnschlussplan_Pen, punkte)
+        PrintEngine.DrawLines(Me.m_Druck_ACAnschlussplan_Pen, punkte)
     End Sub
 
     ''' <summary>
@@ -162,19 +162,19 @@ Partial Public Class PrintRangeACPlan
         wr_Rect = New RectangleF(p_x_pos, p_y_pos, p_wr_breite, p_wr_breite)
         ' The white fill covers anything drawn earlier under the symbol, so lines running behind
         ' it are hidden.
-        Me.Print.FillRectangle(Brushes.White, wr_Rect)
-        Me.Print.DrawRectangle(schwarzerStift, wr_Rect.X, wr_Rect.Y, wr_Rect.Width, wr_Rect.Height)
+        PrintEngine.doPrintRectangle(Brushes.White, wr_Rect)
+        PrintEngine.doPrintRectangle(schwarzerStift, wr_Rect.X, wr_Rect.Y, wr_Rect.Width, wr_Rect.Height)
 
         stringFormat = New StringFormat
 
-        stringPVOutputSize = Me.Print.MeasureString("PV Output 0", p_font)
+        stringPVOutputSize = PrintEngine.MeasureString("PV Output 0", p_font)
         textWidth = stringPVOutputSize.Width
-        stringPVOutputSize = Me.Print.MeasureString("PV Output 0", p_font)
+        stringPVOutputSize = PrintEngine.MeasureString("PV Output 0", p_font)
         textHeight = stringPVOutputSize.Height
 
         ' The diagonal splits the box, with the AC sign in the upper right and "PV Output" in the
         ' lower left.
-        Me.Print.DrawLine(schwarzerStift, wr_Rect.X, wr_Rect.Y, wr_Rect.X + wr_Rect.Width, wr_Rect.Y + wr_Rect.Height)
+        PrintEngine.doPrintLine(schwarzerStift, wr_Rect.X, wr_Rect.Y, wr_Rect.X + wr_Rect.Width, wr_Rect.Y + wr_Rect.Height)
         '=========================================================================================================================
 
         text = "~"
@@ -184,16 +184,16 @@ Partial Public Class PrintRangeACPlan
 
         stringFormat.Alignment = StringAlignment.Far
         stringFormat.LineAlignment = StringAlignment.Near
-        Me.Print.DrawString(text, p_font, schwarzerPinsel, wr_Rect, stringFormat)
+        PrintEngine.doPrintText(text, p_font, schwarzerPinsel, wr_Rect, stringFormat)
 
-        stringPVOutputSize = Me.Print.MeasureString("PV Output", p_font)
+        stringPVOutputSize = PrintEngine.MeasureString("PV Output", p_font)
         textWidth = stringPVOutputSize.Width
-        stringPVOutputSize = Me.Print.MeasureString("PV Output", p_font)
+        stringPVOutputSize = PrintEngine.MeasureString("PV Output", p_font)
         textHeight = stringPVOutputSize.Height
 
         stringFormat.Alignment = StringAlignment.Near
         stringFormat.LineAlignment = StringAlignment.Far
-        Me.Print.DrawString("PV Output", p_font, schwarzerPinsel, wr_Rect, stringFormat)
+        PrintEngine.doPrintText("PV Output", p_font, schwarzerPinsel, wr_Rect, stringFormat)
         '=========================================================================================================================
 
         wr_outerRect = New RectangleF(wr_Rect.X - textHeight, wr_Rect.Y - textHeight, wr_Rect.Width + (2 * textHeight), wr_Rect.Height + (3 * textHeight))
@@ -204,17 +204,17 @@ Partial Public Class PrintRangeACPlan
 
         stringFormat.Alignment = StringAlignment.Near
         stringFormat.LineAlignment = StringAlignment.Far
-        Me.Print.DrawRectangle(gestrichelterStift, wr_outerRect.X, wr_outerRect.Y, wr_outerRect.Width, wr_outerRect.Height)
+        PrintEngine.doPrintRectangle(gestrichelterStift, wr_outerRect.X, wr_outerRect.Y, wr_outerRect.Width, wr_outerRect.Height)
         ' A fixed 25×10 box whose bottom lies one text height below the frame. CInt rounds the
         ' coordinates to whole units.
-        Me.Print.DrawString(Me.Print.getTranslation("") & "" & CStr(p_wrNr + 1) & "", p_font, New Rectangle(CInt(wr_outerRect.X), CInt(wr_outerRect.Y + wr_outerRect.Height + textHeight - 10), 25, 10), stringFormat)
+        PrintEngine.doPrintText(PrintEngine.getText("") & "" & CStr(p_wrNr + 1) & "", p_font, New Rectangle(CInt(wr_outerRect.X), CInt(wr_outerRect.Y + wr_outerRect.Height + textHeight - 10), 25, 10), stringFormat)
         '=========================================================================================================================
 
         stringFormat.Alignment = StringAlignment.Center
         stringFormat.LineAlignment = StringAlignment.Center
 
-        wrNummerText = CStr(Me.Print.getTranslation("") & (p_wrNr + 1))
-        Me.Print.DrawString(wrNummerText, p_font, schwarzerPinsel, New RectangleF(p_x_pos, p_y_pos + p_wr_breite, p_wr_breite, textHeight), stringFormat)
+        wrNummerText = CStr(PrintEngine.getText("") & (p_wrNr + 1))
+        PrintEngine.doPrintText(wrNummerText, p_font, schwarzerPinsel, New RectangleF(p_x_pos, p_y_pos + p_wr_breite, p_wr_breite, textHeight), stringFormat)
 
         p_wrNr = p_wrNr + 1
 
@@ -279,8 +279,8 @@ Partial Public Class PrintRangeACPlan
             center = New PointF(x_pos_start_phaseL1 + (i * u_abstand / 4), yPosDerLinie)
             ' Each column drops from p_y_pos_wr to its line and ends in a square dot of
             ' p_durchmesserpunkte centred on the junction.
-            Me.Print.DrawLine(schwarzerStift, center.X, p_y_pos_wr, x_pos_start_phaseL1 + (i * u_abstand / 4), center.Y)
-            Me.Print.FillRectangle(schwarzerPinsel, center.X - p_durchmesserpunkte / 2, center.Y - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
+            PrintEngine.doPrintLine(schwarzerStift, center.X, p_y_pos_wr, x_pos_start_phaseL1 + (i * u_abstand / 4), center.Y)
+            PrintEngine.doPrintRectangle(schwarzerPinsel, center.X - p_durchmesserpunkte / 2, center.Y - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
 
             If i = 3 Then
                 ' The midpoint between the inverter edge and this line is stored for the i = 4
@@ -289,17 +289,17 @@ Partial Public Class PrintRangeACPlan
                 y_pos_wr = center.Y + ((p_y_pos_wr - center.Y) / 2)
                 ' Slash mark on column 3, centred on the stored midpoint, with a 1×1 square at its
                 ' upper end.
-                Me.Print.DrawLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) - p_linienabstand / 3, y_pos_wr + p_linienabstand / 3, x_pos_start_phaseL1 + (i * u_abstand / 4) + p_linienabstand / 3, y_pos_wr - p_linienabstand / 3)
-                Me.Print.FillRectangle(schwarzerPinsel, x_pos_start_phaseL1 + (i * u_abstand / 4) + p_linienabstand / 3 - 0.5, y_pos_wr - p_linienabstand / 3 - 0.5, 1, 1)
+                PrintEngine.doPrintLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) - p_linienabstand / 3, y_pos_wr + p_linienabstand / 3, x_pos_start_phaseL1 + (i * u_abstand / 4) + p_linienabstand / 3, y_pos_wr - p_linienabstand / 3)
+                PrintEngine.doPrintRectangle(schwarzerPinsel, x_pos_start_phaseL1 + (i * u_abstand / 4) + p_linienabstand / 3 - 0.5, y_pos_wr - p_linienabstand / 3 - 0.5, 1, 1)
             ElseIf i = 4 Then
                 menge = p_linienabstand / 3
                 'runen zeichnen
-                Me.Print.DrawLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) - menge, y_pos_wr + menge, x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge)
+                PrintEngine.doPrintLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) - menge, y_pos_wr + menge, x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge)
                 runenbreite = p_linienabstand / 4
                 ' Vertical stroke at the top end of the slash. It reaches runenbreite plus half
                 ' the pen width to each side, so it meets the slash ends under the pen's
                 ' thickness.
-                Me.Print.DrawLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge + runenbreite + (schwarzerStift.Width / 2), x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge - runenbreite - (schwarzerStift.Width / 2))
+                PrintEngine.doPrintLine(schwarzerStift, x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge + runenbreite + (schwarzerStift.Width / 2), x_pos_start_phaseL1 + (i * u_abstand / 4) + menge, y_pos_wr - menge - runenbreite - (schwarzerStift.Width / 2))
             End If
 
         Next

@@ -47,8 +47,8 @@ Partial Public Class PrintRangeACPlan
             lx_Mittelpunkt = New PointF( _
                                     lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4, p_y_pos_phaseL1 + lx_linien_zaehler * p_linienabstand)
 
-            Call Me.Engine.doPrintLine(lx_pen, lx_Mittelpunkt.X, p_y_pos_wr, lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4, lx_Mittelpunkt.Y)
-            Call Me.Engine.doPrintEllipse(lx_Brush, lx_Mittelpunkt.X - p_durchmesserpunkte / 2, lx_Mittelpunkt.Y - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
+            Call Me.PrintEngine.doPrintLine(lx_pen, lx_Mittelpunkt.X, p_y_pos_wr, lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4, lx_Mittelpunkt.Y)
+            Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_Mittelpunkt.X - p_durchmesserpunkte / 2, lx_Mittelpunkt.Y - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
 
             ' The height set here is read again by the step for the fifth wire, so the fourth wire
             ' must be handled before the fifth.
@@ -58,14 +58,14 @@ Partial Public Class PrintRangeACPlan
                 ' in y.
                 lx_mittelpunkt_y = lx_Mittelpunkt.Y + (p_y_pos_wr - lx_Mittelpunkt.Y) / 2
 
-                Call Me.Engine.doPrintLine(lx_pen, _
+                Call Me.PrintEngine.doPrintLine(lx_pen, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 - p_linienabstand / 3, _
                                         lx_mittelpunkt_y + p_linienabstand / 3, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 + p_linienabstand / 3, _
                                         lx_mittelpunkt_y - p_linienabstand / 3)
 
                 ' A 1×1 dot at the upper-right end of the stroke; the 0.5 offsets centre it.
-                Call Me.Engine.doPrintEllipse(lx_Brush, _
+                Call Me.PrintEngine.doPrintEllipse(lx_Brush, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 + p_linienabstand / 3 - 0.5, _
                                         lx_mittelpunkt_y - p_linienabstand / 3 - 0.5, 1, 1)
             End If
@@ -75,7 +75,7 @@ Partial Public Class PrintRangeACPlan
             If lx_linien_zaehler = 4 Then
                 lx_linienbreite = p_linienabstand / 3
 
-                Call Me.Engine.doPrintLine(lx_pen, _
+                Call Me.PrintEngine.doPrintLine(lx_pen, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 - lx_linienbreite, _
                                         lx_mittelpunkt_y + lx_linienbreite, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 + lx_linienbreite, _
@@ -85,7 +85,7 @@ Partial Public Class PrintRangeACPlan
 
                 ' The bar reaches a quarter spacing plus half the pen width past the stroke end in
                 ' each direction.
-                Call Me.Engine.doPrintLine(lx_pen, _
+                Call Me.PrintEngine.doPrintLine(lx_pen, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 + lx_linienbreite, _
                                         lx_mittelpunkt_y - lx_linienbreite + lx_breite_Drittelkreis + lx_pen.Width / 2, _
                                         lx_mittelpunkt_x + lx_linien_zaehler * lx_seitenlaenge_sicherungsfeld / 4 + lx_linienbreite, _
@@ -122,13 +122,13 @@ Partial Public Class PrintRangeACPlan
         lx_verbindungspunkt_waagerechte_solar_sicherungsseite = p_x_pos_wr + p_abstanderstelinievonrand
 
         'PhaseL1
-        Call Me.Engine.doPrintLine(lx_pen, lx_verbindungspunkt_waagerechte_solar_sicherungsseite, _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lx_verbindungspunkt_waagerechte_solar_sicherungsseite, _
                 p_y_pos_wr, _
                 lx_verbindungspunkt_waagerechte_solar_sicherungsseite, p_y_pos_phase)
 
         'Neutralleiter solarseite
         lx_verbindungspunkt_punkte_solar_ew = lx_verbindungspunkt_waagerechte_solar_sicherungsseite + (p_wr_seite - p_abstanderstelinievonrand * 2) / 2
-        Call Me.Engine.doPrintLine(lx_pen, lx_verbindungspunkt_punkte_solar_ew, _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lx_verbindungspunkt_punkte_solar_ew, _
                 p_y_pos_wr, _
                 lx_verbindungspunkt_punkte_solar_ew, p_y_pos_Neutralleiter)
 
@@ -137,11 +137,11 @@ Partial Public Class PrintRangeACPlan
         lv_mittelpunkt_umlauf_phasen_punkt_1 = New System.Drawing.PointF(lx_verbindungspunkt_punkte_solar_ew + p_Linienabstand / 3, _
                 p_y_pos_Neutralleiter + (p_y_pos_wr - p_y_pos_Neutralleiter) / 2 - p_Linienabstand / 3)
 
-        Call Me.Engine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_1.X, lv_mittelpunkt_umlauf_phasen_punkt_1.Y, _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_1.X, lv_mittelpunkt_umlauf_phasen_punkt_1.Y, _
                 lx_verbindungspunkt_punkte_solar_ew - p_Linienabstand / 3, _
                 p_y_pos_Neutralleiter + (p_y_pos_wr - p_y_pos_Neutralleiter) / 2 + p_Linienabstand / 3)
 
-        Call Me.Engine.doPrintEllipse(lx_Brush, lv_mittelpunkt_umlauf_phasen_punkt_1.X - 0.5, lv_mittelpunkt_umlauf_phasen_punkt_1.Y - 0.5, 1, 1)
+        Call Me.PrintEngine.doPrintEllipse(lx_Brush, lv_mittelpunkt_umlauf_phasen_punkt_1.X - 0.5, lv_mittelpunkt_umlauf_phasen_punkt_1.Y - 0.5, 1, 1)
 
         lp_y_pos_Neutralleiter = p_y_pos_Neutralleiter + p_Linienabstand
         ' 2 * inner width / 2 is the whole inner width, which puts this wire at the right margin.
@@ -151,28 +151,28 @@ Partial Public Class PrintRangeACPlan
                 p_y_pos_Neutralleiter + (p_y_pos_wr - p_y_pos_Neutralleiter) / 2 - p_Linienabstand / 3)
 
         'Linie von LA nach Ln
-        Call Me.Engine.doPrintLine(lx_pen, lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite _
                               , p_y_pos_wr, lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite _
                               , lp_y_pos_Neutralleiter)
 
-        Call Me.Engine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_2.X, lv_mittelpunkt_umlauf_phasen_punkt_2.Y, _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_2.X, lv_mittelpunkt_umlauf_phasen_punkt_2.Y, _
                 lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite - p_Linienabstand / 3, _
                 p_y_pos_Neutralleiter + (p_y_pos_wr - p_y_pos_Neutralleiter) / 2 + p_Linienabstand / 3)
 
         ' Vertical bar across the right end of the third wire's stroke.
-        Call Me.Engine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_2.X, _
+        Call Me.PrintEngine.doPrintLine(lx_pen, lv_mittelpunkt_umlauf_phasen_punkt_2.X, _
                 lv_mittelpunkt_umlauf_phasen_punkt_2.Y - p_Linienabstand / 4 + lx_pen.Width / 2, _
                 lv_mittelpunkt_umlauf_phasen_punkt_2.X, _
                 lv_mittelpunkt_umlauf_phasen_punkt_2.Y + p_Linienabstand / 4 + lx_pen.Width / 2)
 
         'Punkt phase 1
-        Call Me.Engine.doPrintEllipse(lx_Brush, lx_verbindungspunkt_waagerechte_solar_sicherungsseite - p_durchmesserpunkte / 2, p_y_pos_phase - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
+        Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_verbindungspunkt_waagerechte_solar_sicherungsseite - p_durchmesserpunkte / 2, p_y_pos_phase - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
 
         'Punkt neutral solar
-        Call Me.Engine.doPrintEllipse(lx_Brush, lx_verbindungspunkt_punkte_solar_ew - p_durchmesserpunkte / 2, p_y_pos_Neutralleiter - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
+        Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_verbindungspunkt_punkte_solar_ew - p_durchmesserpunkte / 2, p_y_pos_Neutralleiter - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
 
         ' Terminal point on the line one spacing below the neutral.
-        Call Me.Engine.doPrintEllipse(lx_Brush, lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite - p_durchmesserpunkte / 2, lp_y_pos_Neutralleiter - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
+        Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_waagerechter_punkt_Linie_zu_phase_L1_Sicherungsseite - p_durchmesserpunkte / 2, lp_y_pos_Neutralleiter - p_durchmesserpunkte / 2, p_durchmesserpunkte, p_durchmesserpunkte)
 
         Return
     End Sub
@@ -271,31 +271,31 @@ Partial Public Class PrintRangeACPlan
             If neutralleiter_nicht_verdrahtet Then
                 shr_font = New Font("Arial", 3)
 
-                lx_Groesse_aktuelle_Sicherung = Me.Engine.MeasureString("N" & CStr(m_AktuelleKlemmennummer), shr_font)
+                lx_Groesse_aktuelle_Sicherung = Me.PrintEngine.MeasureString("N" & CStr(m_AktuelleKlemmennummer), shr_font)
                 lx_breite_Text_L1_obere_Text = lx_Groesse_aktuelle_Sicherung.Width
 
-                lx_Groesse_aktuelle_Sicherung = Me.Engine.MeasureString("N" & CStr(m_AktuelleKlemmennummer), shr_font)
+                lx_Groesse_aktuelle_Sicherung = Me.PrintEngine.MeasureString("N" & CStr(m_AktuelleKlemmennummer), shr_font)
                 lx_hoehe_Text_L1_obere_Reihe = lx_Groesse_aktuelle_Sicherung.Height
 
                 ' The right-aligned box ends a fifth of the point diameter left of the point, and
                 ' its bottom is at the point's y. The width measured for the N label is reused for
                 ' the L label.
-                Call Me.Engine.doPrintText("N" & CStr(m_AktuelleKlemmennummer), shr_font, _
+                Call Me.PrintEngine.doPrintText("N" & CStr(m_AktuelleKlemmennummer), shr_font, _
                         New Rectangle(CInt(lx_mittelpunkt_x - p_durchmesserpunkte / 5 - lx_breite_Text_L1_obere_Text), _
                                       CInt(lx_oberer_rand + lx_seitenlaenge_sicherungsfeld / 2 + lx_sicherungsgroesse - lx_hoehe_Text_L1_obere_Reihe), _
                                       CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Alignment.topRight)
 
-                Call Me.Engine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
+                Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
                         lx_oberer_rand + lx_seitenlaenge_sicherungsfeld / 2 + lx_sicherungsgroesse, p_durchmesserpunkte, p_durchmesserpunkte)
 
                 ' The L label mirrors the N label above the fuse, with the same gap of
                 ' lx_sicherungsgroesse.
-                Call Me.Engine.doPrintText("L" & CStr(m_AktuelleKlemmennummer), shr_font, _
+                Call Me.PrintEngine.doPrintText("L" & CStr(m_AktuelleKlemmennummer), shr_font, _
                         New Rectangle(CInt(lx_mittelpunkt_x - p_durchmesserpunkte / 5 - lx_breite_Text_L1_obere_Text), _
                                       CInt(lx_oberer_rand - lx_seitenlaenge_sicherungsfeld / 2 - lx_sicherungsgroesse - lx_hoehe_Text_L1_obere_Reihe), _
                                       CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Alignment.topRight)
 
-                Call Me.Engine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
+                Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
                         lx_oberer_rand - lx_seitenlaenge_sicherungsfeld / 2 - lx_sicherungsgroesse, p_durchmesserpunkte, p_durchmesserpunkte)
             End If
 
@@ -347,7 +347,7 @@ Partial Public Class PrintRangeACPlan
 
             If m_Projekt.Wechselrichterliste(p_indexwr).Anschlusswerte.Phasenanzahl = 3 Then
                 ReDim lx_Text(4)
-                lx_Text(0) = Me.Engine.getText("WR") 'WR als text in string array wird wechselrichter
+                lx_Text(0) = Me.PrintEngine.getText("WR") 'WR als text in string array wird wechselrichter
                 lx_Text(1) = CStr(p_Sicherungsnummer + 1)
                 lx_Text(2) = My.Resources.Language_Resources.angeschlossene_strings
                 lx_Text(3) = CStr(m_Projekt.Wechselrichterliste(p_indexwr).Strangzahl)
@@ -355,7 +355,7 @@ Partial Public Class PrintRangeACPlan
                 lx_Sicherungsgroesse = String.Concat(lx_Text)
             ElseIf m_Projekt.Wechselrichterliste(p_indexwr).Anschlusswerte.Phasenanzahl = 2 Then
                 ReDim lx_Text(4)
-                lx_Text(0) = Me.Engine.getText("WR")
+                lx_Text(0) = Me.PrintEngine.getText("WR")
                 lx_Text(1) = CStr(p_Sicherungsnummer + 1)
                 lx_Text(2) = My.Resources.Language_Resources.angeschlossene_strings
                 lx_Text(3) = CStr(m_Projekt.Wechselrichterliste(p_indexwr).Strangzahl)
@@ -363,7 +363,7 @@ Partial Public Class PrintRangeACPlan
                 lx_Sicherungsgroesse = String.Concat(lx_Text)
             Else
                 ReDim lx_Text(4)
-                lx_Text(0) = Me.Engine.getText("WR")
+                lx_Text(0) = Me.PrintEngine.getText("WR")
                 lx_Text(1) = CStr(p_Sicherungsnummer + 1)
                 lx_Text(2) = My.Resources.Language_Resources.angeschlossene_strings
                 lx_Text(3) = CStr(m_Projekt.Wechselrichterliste(p_indexwr).Strangzahl)
@@ -374,15 +374,15 @@ Partial Public Class PrintRangeACPlan
             ' Inverters without strings get no caption; a missing list entry draws nothing at all.
             If m_Projekt.Wechselrichterliste(p_indexwr).Strangzahl > 0 Then
 
-                lx_Groesse_aktuelle_Sicherung = Me.Engine.MeasureString(lx_Sicherungsgroesse, p_font)
+                lx_Groesse_aktuelle_Sicherung = Me.PrintEngine.MeasureString(lx_Sicherungsgroesse, p_font)
                 lx_breite_text_L1_obere_Text = lx_Groesse_aktuelle_Sicherung.Width
 
-                lx_Groesse_aktuelle_Sicherung = Me.Engine.MeasureString(lx_Sicherungsgroesse, p_font)
+                lx_Groesse_aktuelle_Sicherung = Me.PrintEngine.MeasureString(lx_Sicherungsgroesse, p_font)
                 lx_htext_untere_Reihe = lx_Groesse_aktuelle_Sicherung.Height
 
                 ' The text's right edge sits at the inverter x, vertically centred on p_y_pos_wr
                 ' and truncated to an integer, in a fixed 50×10 box.
-                Call Me.Engine.doPrintText(lx_Sicherungsgroesse, p_font, New RectangleF(p_x_pos_wr - lx_breite_text_L1_obere_Text, CInt(p_y_pos_wr - lx_htext_untere_Reihe / 2), 50, 10), Alignment.bottomLeft)
+                Call Me.PrintEngine.doPrintText(lx_Sicherungsgroesse, p_font, New RectangleF(p_x_pos_wr - lx_breite_text_L1_obere_Text, CInt(p_y_pos_wr - lx_htext_untere_Reihe / 2), 50, 10), Alignment.bottomLeft)
             End If
 
         End If

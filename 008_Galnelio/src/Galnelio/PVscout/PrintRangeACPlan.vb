@@ -373,7 +373,7 @@ Partial Public Class PrintRangeACPlan
     ' Ränder des Ausdrucks
     Public Overrides Sub Border(ByRef r_borderLeft_mm As Single, ByRef r_borderTop_mm As Single, ByRef r_borderRight_mm As Single, ByRef r_borderBottom_mm As Single)
         ' The AC plan has no borders of its own and uses the default borders of the print engine.
-        Me.printing.DefaultBorder_mm(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
+        PrintEngine.DefaultBorder_mm(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
 
     End Sub
 #End Region
@@ -388,31 +388,31 @@ Partial Public Class PrintRangeACPlan
                 If Galnelio.PrintEngine.MultiSeitenDruck Then
                     ' The page count is registered with the multi-page print before every page,
                     ' not just the first one.
-                    Call Me.printing.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan)
+                    Call PrintEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan)
                 End If
 
                 ' print returns True for every call made while m_ACPlan was set, including the
                 ' call that finishes the plan. hasMorePages reports the end afterwards through the
                 ' cleared m_ACPlan.
-                If Me.druckeACPlanSeite(Me.printing.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
+                If Me.druckeACPlanSeite(PrintEngine.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
                     Me.m_ACPlan = False
                     Me.m_aktuelleUnterseite_ACPlan = 0
                     If Galnelio.PrintEngine.MultiSeitenDruck Then
                         ' m_ACPlan is already False here, so setMultiSeitenDrucken is told that
                         ' this section is finished.
-                        Call Me.printing.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan, Me.m_ACPlan)
+                        Call PrintEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan, Me.m_ACPlan)
                     End If
                 End If
             Else
                 If Galnelio.PrintEngine.MultiSeitenDruck Then
-                    Call Me.printing.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan)
+                    Call PrintEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan)
                 End If
 
-                If Me.druckeACPlanSeite(Me.printing.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
+                If Me.druckeACPlanSeite(PrintEngine.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
                     Me.m_ACPlan = False
                     Me.m_aktuelleUnterseite_ACPlan = 0
                     If Galnelio.PrintEngine.MultiSeitenDruck Then
-                        Call Me.printing.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan, Me.m_ACPlan)
+                        Call PrintEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan, Me.m_ACPlan)
                     End If
                 End If
             End If
@@ -471,7 +471,7 @@ Partial Public Class PrintRangeACPlan
         Const m_AbstandZuTabelle As Single = 2
 
         Dim szUeberschrift As SizeF
-        szUeberschrift = MyBase.printing.doMeasureString("ActorTable_konfigurieren", m_fontArial10Bold)
+        szUeberschrift = PrintEngine.MeasureString("ActorTable_konfigurieren", m_fontArial10Bold)
 
         ' Only the height of the measured text is used, as the line height of the bold 10 font.
         ' The heading number is the sub-page counter plus one, so the cover (counter 0) would be
@@ -484,15 +484,15 @@ Partial Public Class PrintRangeACPlan
         ' next two start at 1/1.2 and 1/1.05 of the width and end at the same right edge. Example
         ' with width 240: the second starts 200 in and is 42 wide, and the third starts about
         ' 228.6 in and is about 13.4 wide.
-        Call MyBase.printing.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0, p_rect.Y + 3, p_rect.Width + 2.0, m_ueberschriftHoehe)
+        Call PrintEngine.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0, p_rect.Y + 3, p_rect.Width + 2.0, m_ueberschriftHoehe)
 
-        Call MyBase.printing.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0 + p_rect.Width / 1.2, p_rect.Y + 3, p_rect.Width + 2.0 - p_rect.Width / 1.2, m_ueberschriftHoehe)
+        Call PrintEngine.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0 + p_rect.Width / 1.2, p_rect.Y + 3, p_rect.Width + 2.0 - p_rect.Width / 1.2, m_ueberschriftHoehe)
 
-        Call MyBase.printing.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0 + p_rect.Width / 1.05, p_rect.Y + 3, p_rect.Width + 2.0 - p_rect.Width / 1.05, m_ueberschriftHoehe)
+        Call PrintEngine.doPrintRectangle(Me.m_brushGrauLight, p_rect.X - 1.0 + p_rect.Width / 1.05, p_rect.Y + 3, p_rect.Width + 2.0 - p_rect.Width / 1.05, m_ueberschriftHoehe)
 #End Region
 
         ' Ausgabe der Überschrift
-        MyBase.printing.printString(MyBase.printing.getText("Bezeichnung") & " " & CStr(Me.m_aktuelleUnterseite_ACPlan + 1), Me.m_fontArial10Bold, New RectangleF(p_rect.X, p_rect.Y + 3, p_rect.Width, m_ueberschriftHoehe), PrintEngine.Alignment.CENTERED)
+        PrintEngine.doPrintText(PrintEngine.getText("Bezeichnung") & " " & CStr(Me.m_aktuelleUnterseite_ACPlan + 1), Me.m_fontArial10Bold, New RectangleF(p_rect.X, p_rect.Y + 3, p_rect.Width, m_ueberschriftHoehe), PrintEngine.Alignment.CENTERED)
 
         ' Variable für den Rand zur Table - Bereich
         Dim rv As New RectangleF(p_rect.X, p_rect.Y + m_ueberschriftHoehe + m_AbstandZuTabelle, p_rect.Width, p_rect.Height - m_ueberschriftHoehe)

@@ -25,21 +25,21 @@ Partial Public Class PrintRangeAuslegung
         zeichneSchaltbildGenerator(True, p_verschaltung)
         zeichneVerdrahtungGenerator(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            zeichenDCFeederStecknummerDrucken(Me.Sprache.GetString("lblStringEinspeisung"), p_verkabelungZeichnenDrucken, p_verschaltung)
+            zeichenDCFeederStecknummerDrucken(PrintEngine.getText("lblStringEinspeisung"), p_verkabelungZeichnenDrucken, p_verschaltung)
         End If
         zeichneSchaltbildDCFeeder(True, p_verschaltung)
         zeichneVerdrahtungKabelFeederZuWR(False, p_verkabelungZeichnenDrucken)
         zeichneSchaltbildImageEmpty(False, p_verschaltung)
         zeichenY3SteckersVonWrNachGC(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            zeichneGeneratorDC3StecknummerDrucken(Me.Sprache.GetString("lblStringEinspeisung"), p_verschaltung)
+            zeichneGeneratorDC3StecknummerDrucken(PrintEngine.getText("lblStringEinspeisung"), p_verschaltung)
         End If
         zeichneSchaltbildYStecker(False, p_verschaltung)
         zeichneVerdrahtungYStecker(False, p_verkabelungZeichnenDrucken)
         zeichneSchaltbildMV(True, p_verschaltung)
         zeichneVerdrahtungKabelFeederZuMV(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            zeichenY3StecknummerDrucken(Me.Sprache.GetString("lblStringEinspeisung"), p_verschaltung)
+            zeichenY3StecknummerDrucken(PrintEngine.getText("lblStringEinspeisung"), p_verschaltung)
         End If
         zeichneSchaltbildLegende(False)
         ' The cursor moves below the schematic with a gap of 2, so the columns or the cabling list
@@ -126,14 +126,14 @@ Partial Public Class PrintRangeAuslegung
         zeichneSchaltbildDCFeeder(False, p_verschaltung)
         zeichneVerdrahtungKabelFeederZuWR(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            zeichneMVStecknummerDrucken(Me.Sprache.GetString("lblStringEinspeisung"), p_verschaltung)
+            zeichneMVStecknummerDrucken(PrintEngine.getText("lblStringEinspeisung"), p_verschaltung)
         End If
         zeichneSchaltbildImageEmpty(False, p_verschaltung)
         zeichenY3SteckersVonWrNachGC(False, p_verkabelungZeichnenDrucken)
         zeichneSchaltbildYStecker(True, p_verschaltung)
         zeichneVerdrahtungYStecker(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            zeichneMVY3StecknummerDrucken(Me.Sprache.GetString("lblStringEinspeisung"), p_verschaltung)
+            zeichneMVY3StecknummerDrucken(PrintEngine.getText("lblStringEinspeisung"), p_verschaltung)
         End If
         zeichneSchaltbildMV(False, p_verschaltung)
         zeichneVerdrahtungKabelFeederZuMV(True, p_verkabelungZeichnenDrucken)

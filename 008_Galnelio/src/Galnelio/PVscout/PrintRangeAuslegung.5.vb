@@ -39,25 +39,25 @@ Partial Public Class PrintRangeAuslegung
         If p_verkabelungZeichnenDrucken Then
             ' In this layout, labels are drawn right after their cabling, and only when cabling is
             ' printed.
-            prgAusleg.zeichneKabelbeschriftung(Me.Sprache.getText(""), p_verkabelungZeichnenDrucken, p_verschaltung)
+            prgAusleg.zeichneKabelbeschriftung(PrintEngine.getText(""), p_verkabelungZeichnenDrucken, p_verschaltung)
         End If
 
         prgAusleg.zeichneGenerator(True, p_verschaltung)
         prgAusleg.zeichneVerkabelungGenerator(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         prgAusleg.zeichneDCFreischalter(True, p_verschaltung)
         prgAusleg.zeichneVerkabelungDCFreischalter(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         prgAusleg.zeichneMVYStecker(True, p_verschaltung)
         prgAusleg.zeichneVerkabelungMVYStecker(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         ' In this layout the connection and its cabling get no label.
@@ -164,7 +164,7 @@ Partial Public Class PrintRangeAuslegung
         prgAusleg.zeichneGenerator(False, p_verschaltung)
         prgAusleg.zeichneVerkabelungGenerator(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         prgAusleg.zeichneDCFreischalter(False, p_verschaltung)
@@ -173,13 +173,13 @@ Partial Public Class PrintRangeAuslegung
         prgAusleg.zeichneMVYStecker(True, p_verschaltung)
         prgAusleg.zeichneVerkabelungMVYStecker(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         prgAusleg.zeichneAnschluss(True, p_verschaltung)
         prgAusleg.zeichneVerkabelungAnschluss(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            prgAusleg.zeichneBeschriftung(Me.Sprache.getText(""), p_verschaltung)
+            prgAusleg.zeichneBeschriftung(PrintEngine.getText(""), p_verschaltung)
         End If
 
         prgAusleg.zeichneAbschluss(False)

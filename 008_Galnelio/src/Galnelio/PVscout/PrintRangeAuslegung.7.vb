@@ -95,35 +95,35 @@ Partial Public Class PrintRangeAuslegung
             If p_verkabelungZeichnenDrucken Then
                 ' Header texts are only printed together with the cabling. The separators above
                 ' receive the same flag.
-                .zeichneKopfTextGenerator(m_engine.GetText("Verkabelung n zu Y-Stecker ..."), p_verkabelungZeichnenDrucken, p_verschaltung)
+                .zeichneKopfTextGenerator(PrintEngine.GetText("Verkabelung n zu Y-Stecker ..."), p_verkabelungZeichnenDrucken, p_verschaltung)
             End If
 
             'Y-Stecker
             .zeichneKopfYStecker(True, p_verschaltung)
             .zeichneKopfTrennerYStecker(True, p_verkabelungZeichnenDrucken)
             If p_verkabelungZeichnenDrucken Then
-                .zeichneKopfTextYStecker(m_engine.GetText(""), p_verschaltung)
+                .zeichneKopfTextYStecker(PrintEngine.GetText(""), p_verschaltung)
             End If
 
             'DCF
             .zeichneKopfDCF(True, p_verschaltung)
             .zeichneKopfTrennerDCF(True, p_verkabelungZeichnenDrucken)
             If p_verkabelungZeichnenDrucken Then
-                .zeichneKopfTextDCF(m_engine.GetText(""), p_verschaltung)
+                .zeichneKopfTextDCF(PrintEngine.GetText(""), p_verschaltung)
             End If
 
             'MV
             .zeichneKopfMV(True, p_verschaltung)
             .zeichneKopfTrennerMV(True, p_verkabelungZeichnenDrucken)
             If p_verkabelungZeichnenDrucken Then
-                .zeichneKopfTextMV(m_engine.GetText(""), p_verschaltung)
+                .zeichneKopfTextMV(PrintEngine.GetText(""), p_verschaltung)
             End If
 
             'Wechselrichter
             .zeichneKopfWechselrichter(True, p_verschaltung)
             .zeichneKopfTrennerWechselrichter(True, p_verkabelungZeichnenDrucken)
             If p_verkabelungZeichnenDrucken Then
-                .zeichneKopfTextWechselrichter(m_engine.GetText(""), p_verschaltung)
+                .zeichneKopfTextWechselrichter(PrintEngine.GetText(""), p_verschaltung)
             End If
 
             ' The frame is drawn once, after all five header cells.
@@ -253,7 +253,7 @@ Partial Public Class PrintRangeAuslegung
         Dim steckverteiler As Object = EinzelneVerschaltungsAusgabenZeilenNachKategorieUndStufe(p_verschaltung)
 
         'Beschriftung
-        DrucktextAnPrintRange(m_engine, m_engine.GetText(""), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
+        DrucktextAnPrintRange(m_engine, PrintEngine.GetText(""), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
 
         ' In two-field mode, both small fields start at the vertical border computed for one
         ' full-size square. The pair therefore spans 2 × small width + gap from that border.
@@ -280,26 +280,26 @@ Partial Public Class PrintRangeAuslegung
             pvGeneratorDreieckHeight = kleineGenerator * m_AuslegungProcentDreieckHoeheImPVGenerator
 
             'oberer Generator
-            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, kleineGenerator, kleineGenerator)
+            PrintEngine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, kleineGenerator, kleineGenerator)
 
             'unterer Generator
-            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, kleineGenerator, kleineGenerator)
+            PrintEngine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, kleineGenerator, kleineGenerator)
 
             'Dreieck oberer Generator
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus)
 
             'Dreieck unterer Generator
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight)
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator / 2, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand + pvGeneratorDreieckHeight, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator + abstand)
 
             'Leitungen zum Ystecker
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2)
             ' The second feed line sits one small field plus the gap below the first, at the
             ' middle of the lower field.
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + kleineGenerator, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator, generatorStartX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus + kleineGenerator / 2 + abstand + kleineGenerator)
 
-            DrucktextAnPrintRange(m_engine, m_engine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
+            DrucktextAnPrintRange(m_engine, PrintEngine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
             'neues X
             m_CursorX += (pvGeneratorWidth - kleineGenerator) / 2 + kleineGenerator
@@ -307,13 +307,13 @@ Partial Public Class PrintRangeAuslegung
         Else
 
             'ein Generator
-            m_engine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, pvGeneratorWidth, pvGeneratorWidth)
+            PrintEngine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, pvGeneratorWidth, pvGeneratorWidth)
 
             'Dreieck
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + pvGeneratorYBorderMinus, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX + pvGeneratorWidth / 2, m_CursorY + pvGeneratorYBorderMinus + pvGeneratorDreieckHeight, m_CursorX + pvGeneratorWidth, m_CursorY + pvGeneratorYBorderMinus)
 
-            DrucktextAnPrintRange(m_engine, m_engine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
+            DrucktextAnPrintRange(m_engine, PrintEngine.GetText("Ystecker = ") & steckverteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, pvGeneratorWidth, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
             'neues X
             m_CursorX += pvGeneratorWidth
@@ -348,10 +348,10 @@ Partial Public Class PrintRangeAuslegung
             linienAbstand += pvGeneratorWidth * m_AuslegungProcentKleinesFeldZuGrossenFeldSize / 2
 
             'obere Leitung
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 - linienAbstand)
 
             'untere Leitung
-            m_engine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand)
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand, m_CursorX + steckverteilerWidth, m_CursorY + m_AuslegungSchaltbildHeight / 2 + linienAbstand)
 
             If p_verkabelungZeichnenDrucken = True Then
                 ' The line offsets are rounded to Integer by CInt, while the half width stays

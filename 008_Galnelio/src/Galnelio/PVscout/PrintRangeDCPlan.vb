@@ -424,7 +424,7 @@ Partial Public Class PrintRangeDCPlan
         ' below it.
         servise_Rechteck = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - (1.2 * service_Hoehe), p_rect.Width, service_Hoehe)
 
-        printEngine.PrintString(servie_string, m_fontArial6Regular, servise_Rechteck, Galnelio.Druck.PrintEngine.Alignment.Middle)
+        printEngine.doPrintText(servie_string, m_fontArial6Regular, servise_Rechteck, Galnelio.Druck.PrintEngine.Alignment.Middle)
 
         servise_Rechteck = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - (1.2 * service_Hoehe), p_rect.Width, p_rect.Height - service_Hoehe)
 

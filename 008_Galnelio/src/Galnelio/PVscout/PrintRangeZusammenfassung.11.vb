@@ -45,28 +45,28 @@ Partial Public Class PrintRangeZusammenfassung
                     ))
             End If
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.Engine.getText("") & " PR"), _
-                    CStr(FormatiereWert(Math.Round(spezErtrag), "", Me.Engine.getText(""))), left, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
+                    CStr(FormatiereWert(Math.Round(spezErtrag), "", Me.PrintEngine.getText(""))), left, "", 0.0F, False)
 
             ' Annual yield is derived from the specific yield, e.g. getLeistung 10000 gives 10000
             ' / 1000 * 950 = 9500.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.Engine.getText("") & " PR"), _
-                    CStr(FormatiereWert(Math.Round(CDec(m_Kombination.getLeistung(False) / 1000 * CDbl(spezErtrag))), "", Me.Engine.getText(""))), _
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
+                    CStr(FormatiereWert(Math.Round(CDec(m_Kombination.getLeistung(False) / 1000 * CDbl(spezErtrag))), "", Me.PrintEngine.getText(""))), _
                     left, "", 0.0F, False)
         End If
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.Engine.getText("") & " PR"), _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
                 CStr(FormatiereWert(Math.Round(CDec(ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent( _
                       m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), _
                       ModPVscout.getTemperatrurarray(), ModPVscout.getReferenz() _
-                    ))), "", Me.Engine.getText(""))), _
+                    ))), "", Me.PrintEngine.getText(""))), _
                 left, "", 0.0F, False)
 
         ' This correction factor feeds the annual yield computed by the combination itself.
         Dim faktor As Decimal = g_projekt.getKorrekturwert()
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.Engine.getText("") & " PR"), _
-                CStr(FormatiereWert(Math.Round(CDec(m_Kombination.berechneJahresertrag(True, True, CDbl(faktor)))), "", Me.Engine.getText(""))), _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
+                CStr(FormatiereWert(Math.Round(CDec(m_Kombination.berechneJahresertrag(True, True, CDbl(faktor)))), "", Me.PrintEngine.getText(""))), _
                 left, "", 0.0F, False)
 
         ' Without an active utilisation check the block ends after the value lines.
@@ -82,7 +82,7 @@ Partial Public Class PrintRangeZusammenfassung
            g_projekt.getAnlagendaten().getTyp() = "" AndAlso _
            Not g_projekt.isAusnahme() Then
 
-            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.PrintEngine.doPrintText(Me.PrintEngine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             ' Each warning is followed by 5 units of vertical space.
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
@@ -90,14 +90,14 @@ Partial Public Class PrintRangeZusammenfassung
         ElseIf auslastung >= 30 AndAlso auslastung < 100 AndAlso _
            g_projekt.getAnlagendaten().getTyp() = "" Then
 
-            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.PrintEngine.doPrintText(Me.PrintEngine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
 
         ElseIf auslastung >= 100 AndAlso _
            g_projekt.getAnlagendaten().getTyp() = "" Then
 
-            Me.Engine.doPrintText(Me.Engine.getText(""), m_fontArial6Regular, _
+            Me.PrintEngine.doPrintText(Me.PrintEngine.getText(""), m_fontArial6Regular, _
                     New HatchBrush(getSchraffur(), getWarnfarbe(), getWarnfarbe()), p_printingArea, Alignment.Left)
             p_printingArea = doAddSpace(p_printingArea, 0.0F, 5.0F)
         End If

@@ -14,11 +14,11 @@ Namespace Galnelio.PVscout
         Private Function druckeGesamtPVGeneratordaten(ByVal p_printingArea As RectangleF) As RectangleF
             Dim infoWidth As Single = p_printingArea.Width / 2
 
-            Dim ueberschriftHoehe As Single = Drucker.druckeUeberschrift(True, p_printingArea, Drucker.getText("Zusammenfassung.PVGenerator"))
+            Dim ueberschriftHoehe As Single = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("Zusammenfassung.PVGenerator"))
             p_printingArea = verschiebeBereich(p_printingArea, 0, ueberschriftHoehe)
 
             Dim iModulanzahl As Integer = Global.ModPVscout.g_projekt.getAnzahlModule()
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Drucker.getText("Zusammenfassung.PVModule") & ":", CStr(iModulanzahl) & " " & Drucker.getText("Einheit.Stueck"), infoWidth, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Zusammenfassung.PVModule") & ":", CStr(iModulanzahl) & " " & PrintEngine.getText("Einheit.Stueck"), infoWidth, "", 0, False)
 
             Dim mysum As Decimal = 0
 
@@ -28,7 +28,7 @@ Namespace Galnelio.PVscout
                 Dim aktModul As SSA.PVModul = DirectCast(dz.PVModul, SSA.PVModul)
                 mysum += CDec(dz.AnzahlModule) * aktModul.Nennleistung
             Next
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Drucker.getText("Zusammenfassung.Generatorleistung") & ":", CStr(mysum / 1000) & " " & Drucker.getText("Einheit.kWp"), infoWidth, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Zusammenfassung.Generatorleistung") & ":", CStr(mysum / 1000) & " " & PrintEngine.getText("Einheit.kWp"), infoWidth, "", 0, False)
 
             ' Specific yield and nominal power are printed only when a combination is set.
             If m_Kombination IsNot Nothing Then
@@ -36,8 +36,8 @@ Namespace Galnelio.PVscout
 
                 Dim iLeistung_Jahr_Nenn As Decimal = CDec(m_Kombination.getPNMgesamt(False))
 
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Drucker.getText("Zusammenfassung.SpezErtrag") & ":", CStr(iSpezErtrag) & " " & Drucker.getText("Zusammenfassung.kWhProKWp"), infoWidth, "", 0, False)
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Drucker.getText("Zusammenfassung.Nennleistung") & ":", CStr(iLeistung_Jahr_Nenn) & " " & Drucker.getText("Einheit.kW"), infoWidth, "", 0, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Zusammenfassung.SpezErtrag") & ":", CStr(iSpezErtrag) & " " & PrintEngine.getText("Zusammenfassung.kWhProKWp"), infoWidth, "", 0, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Zusammenfassung.Nennleistung") & ":", CStr(iLeistung_Jahr_Nenn) & " " & PrintEngine.getText("Einheit.kW"), infoWidth, "", 0, False)
             End If
 
             Dim iLinesPrintedUntilNow As Integer = 0
@@ -46,7 +46,7 @@ Namespace Galnelio.PVscout
             Dim myprintInfo As SSD.DruckdatenEigeneSeiten = DirectCast(getPrintInfo(), SSD.DruckdatenEigeneSeiten)
             ' A caption must exist at index 0 whenever a first picture exists.
             If myprintInfo IsNot Nothing AndAlso myprintInfo.Bilderliste IsNot Nothing AndAlso myprintInfo.Bilderliste.Count > 0 AndAlso myprintInfo.Bilderliste(0) IsNot Nothing Then
-                iLinesPrintedUntilNow = CInt(iLinesPrintedUntilNow + Drucker.writeInto(CDec(infoWidth / 2), p_printingArea, myprintInfo.Bilderliste(0), myprintInfo.Bildertextliste(0)))
+                iLinesPrintedUntilNow = CInt(iLinesPrintedUntilNow + PrintEngine.writeInto(CDec(infoWidth / 2), p_printingArea, myprintInfo.Bilderliste(0), myprintInfo.Bildertextliste(0)))
             End If
 
             ' The returned area shrinks by the space the picture took, so later sections start

@@ -45,7 +45,7 @@ Partial Public Class PrintRangeZusammenfassung
         If p_printingArea.Bottom < p_printingArea.Top + metaHeight + 80 Then Return False
 
         ' The title is printed on every call, so continuation pages repeat it.
-        metaHeight = Me.Engine.doPrintHeadlineSub(True, p_printingArea, Me.Engine.GetText("Anlagendaten"))
+        metaHeight = Me.PrintEngine.doPrintHeadlineSub(True, p_printingArea, Me.PrintEngine.GetText("Anlagendaten"))
         p_printingArea = Me.doNewLine(p_printingArea, 0.0F, metaHeight)
 
         dachZeilenHoehe = 0.0F
@@ -65,18 +65,18 @@ Partial Public Class PrintRangeZusammenfassung
             If DachnamenDrucken() Then
                 Text = CStr(Lokalisieren(dz.Dachname, False))
             End If
-            textGroesse = Me.Engine.MeasureString(Text, m_fontsKey)
+            textGroesse = Me.PrintEngine.MeasureString(Text, m_fontsKey)
             ' The rectangle is only as wide as the measured text plus 5, so the name stays on one
             ' line. The line height comes from what was actually drawn.
-            gedruckteGroesse = Me.Engine.doPrintText(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+            gedruckteGroesse = Me.PrintEngine.doPrintText(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
             dachZeilenHoehe = gedruckteGroesse.Height
             p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 
             'Anzahl Module
             pmodule = dz.AnzahlModule
             p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
-                                                Me.Engine.GetText("AnzahlModule") & ":",
-                                                CStr(pmodule) & " " & Me.Engine.GetText("Stück"),
+                                                Me.PrintEngine.GetText("AnzahlModule") & ":",
+                                                CStr(pmodule) & " " & Me.PrintEngine.GetText("Stück"),
                                                 column, "", 0.0F, False)
 
             ' A roof without a module gets only its module count. The type and kWp lines are
@@ -88,14 +88,14 @@ Partial Public Class PrintRangeZusammenfassung
             If DachzeichnungsOverview IsNot Nothing Then
                 'Modultyp
                 p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
-                                                    Me.Engine.GetText("Modul") & ":",
+                                                    Me.PrintEngine.GetText("Modul") & ":",
                                                     DachzeichnungsOverview.Hersteller & " - " & DachzeichnungsOverview.Bezeichnung,
                                                     column, "", 0.0F, False)
 
                 'Leistung in kWp
                 p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
-                                                    Me.Engine.GetText("StückKWP") & ":",
-                                                    CStr(CDec(pmodule) * DachzeichnungsOverview.Nennleistung / 1000D) & " " & Me.Engine.GetText("KWp"),
+                                                    Me.PrintEngine.GetText("StückKWP") & ":",
+                                                    CStr(CDec(pmodule) * DachzeichnungsOverview.Nennleistung / 1000D) & " " & Me.PrintEngine.GetText("KWp"),
                                                     column, "", 0.0F, False)
             End If
 
@@ -113,14 +113,14 @@ Partial Public Class PrintRangeZusammenfassung
         '-----------------------------------------
         '   Gesamtanlage
         '-----------------------------------------
-        textGroesse = Me.Engine.MeasureString(Me.Engine.GetText("Gesamtanlage"), m_fontsKey)
-        gedruckteGroesse = Me.Engine.doPrintText(Me.Engine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+        textGroesse = Me.PrintEngine.MeasureString(Me.PrintEngine.GetText("Gesamtanlage"), m_fontsKey)
+        gedruckteGroesse = Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
         dachZeilenHoehe = gedruckteGroesse.Height
         p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 
         ' Printed with an empty unit field.
         leistungGesamt = g_projekt.Gesamtleistung
-        p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.Engine.GetText("Gesamtleistung") & ":", CStr(leistungGesamt), column, "", 0.0F, False)
+        p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.GetText("Gesamtleistung") & ":", CStr(leistungGesamt), column, "", 0.0F, False)
 
         abstandEingefuegt = False
 
@@ -132,7 +132,7 @@ Partial Public Class PrintRangeZusammenfassung
            g_projekt.MaxAuflast > CDec(g_projekt.Ballaststeine(0).GetGewicht(False) / 1000) Then
             ' Shown only for a flat roof when MaxAuflast is greater than the first ballast stone's
             ' weight divided by 1000.
-            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.Engine.GetText("HinweisBallast"), "", column, "", 0.0F, False)
+            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.GetText("HinweisBallast"), "", column, "", 0.0F, False)
         End If
 
         'Gebäudehöhe in m
@@ -150,7 +150,7 @@ Partial Public Class PrintRangeZusammenfassung
            Not g_projekt.Gebaeude.Bodenmontage AndAlso
            hoehe >= 30 Then
             ' Shown only for a flat roof that is not ground-mounted and is at least 30 m high.
-            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.Engine.GetText("HinweisGebaeudehoehe"), "", column, "", 0.0F, False)
+            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.GetText("HinweisGebaeudehoehe"), "", column, "", 0.0F, False)
         ElseIf abstandEingefuegt Then
             p_printingArea.Y = p_printingArea.Y + 5.0F
             p_printingArea.Height = p_printingArea.Height - 5.0F
@@ -160,19 +160,19 @@ Partial Public Class PrintRangeZusammenfassung
         '---- Lastwerte
         '-------------------------------------------
         p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
-                                            Me.Engine.GetText("Lastwerte") & ":",
-                                            GetWertMinimum().ToString("0.00") & " " & Me.Engine.GetText("EinheitLast") & " / " &
-                                            GetWertMaximum().ToString("0.00") & " " & Me.Engine.GetText("EinheitLast") & " (" &
-                                            GetWertMittel().ToString("0.00") & " " & Me.Engine.GetText("EinheitLast") & ")",
+                                            Me.PrintEngine.GetText("Lastwerte") & ":",
+                                            GetWertMinimum().ToString("0.00") & " " & Me.PrintEngine.GetText("EinheitLast") & " / " &
+                                            GetWertMaximum().ToString("0.00") & " " & Me.PrintEngine.GetText("EinheitLast") & " (" &
+                                            GetWertMittel().ToString("0.00") & " " & Me.PrintEngine.GetText("EinheitLast") & ")",
                                             column, "", 0.0F, False)
 
         '-------------------------------------------
         '---- Randabstände
         '-------------------------------------------
         p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
-                                            Me.Engine.GetText("Randabstaende") & ":",
-                                            GetAbstandMinimum().ToString("0.00") & " " & Me.Engine.GetText("EinheitAbstand") & " / " &
-                                            GetAbstandMaximum().ToString("0.00") & " " & Me.Engine.GetText("EinheitAbstand"),
+                                            Me.PrintEngine.GetText("Randabstaende") & ":",
+                                            GetAbstandMinimum().ToString("0.00") & " " & Me.PrintEngine.GetText("EinheitAbstand") & " / " &
+                                            GetAbstandMaximum().ToString("0.00") & " " & Me.PrintEngine.GetText("EinheitAbstand"),
                                             column, "", 0.0F, False)
 
         Return True
