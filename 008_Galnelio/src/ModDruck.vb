@@ -85,7 +85,7 @@ Module ModDruck
                         ' below always passes as `False` is set here. This page therefore carries
                         ' that single layer, one page per roof, whatever other drawing options are
                         ' selected.
-                        pPE.addPrintRage(New PrintRangeDachzeichnung(myDach, AusdruckSW, False, False, False, False, False, False, False, False, True, False, False, False, False))
+                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeDachzeichnung(myDach, AusdruckSW, False, False, False, False, False, False, False, False, True, False, False, False, False))
                     Next
                 End If
             End If
@@ -166,7 +166,7 @@ Module ModDruck
                         ' `istDruckZenlalioMoeglich` return `False` unconditionally, so those three
                         ' flags are always `False` whatever the selection. The last flag needs a
                         ' flat roof with a ballasted frame, plus at least one of three selections.
-                        pPE.addPrintRage(New PrintRangeDachzeichnung(mDach, _
+                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeDachzeichnung(mDach, _
                                          AusdruckSW, _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungPVGenerator), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungGestellsystem), _
@@ -415,6 +415,7 @@ Module ModDruck
                     ModInfragisticsPdf.BerichtsdateiAnhandBilderListeErstellen_Manuell(CType(pPE.PrintToImage, PrintToImage).BilderListe, Infragistics.Documents.Report.FileFormat.Pdf)
                     Exit Sub
                 End If
+                ModInfragisticsPdf.BerichtsdateiAnhandBilderListeErstellen(CType(pPE.PrintToImage, PrintToImage).BilderListe, Infragistics.Documents.Report.FileFormat.Pdf)
             Else
                 ' The parts-list-only rule needs an offer bill of materials; without one, the job
                 ' prints whatever was collected.

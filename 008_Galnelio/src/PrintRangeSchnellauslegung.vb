@@ -26,6 +26,21 @@ Public Class PrintRangeSchnellauslegung
     Dim m_AktuellerVerschaltungIndex As Integer
     Dim maxVerschaltungsIndex As Integer
 
+    ''' <summary>
+    ''' Der Bereich der Schnellauslegung mit Standort, Dächern, Wechselrichter, Ergebnis und
+    ''' Anwenderdaten; p_Vorgabe wählt die Seite, die nach reset() gedruckt wird.
+    ''' </summary>
+    Public Sub New(ByVal p_Vorgabe As Boolean, ByVal p_Standort As Standort.Standort, ByVal p_StandortListe As StandortListe, ByVal p_ListDacher As DaecherListe, ByVal p_WR As Artikel.Wechselrichter, ByVal p_SchnellauslegungErgebnisObjekt As Object, ByVal p_Anwenderdaten As Kontakt.Anwenderdaten)
+        m_SeiteSchnellauslegung1Vorgabe = p_Vorgabe
+        m_Standort = p_Standort
+        m_StandortListe = p_StandortListe
+        m_ListDacher = p_ListDacher
+        m_WR = p_WR
+        m_SchnellauslegungErgebnisObjekt = p_SchnellauslegungErgebnisObjekt
+        m_Anwenderdaten = p_Anwenderdaten
+        initFonts()
+    End Sub
+
     Public Overrides Function hasMorePages() As Boolean
         Dim morePages As Boolean = False
         Return morePages Or Me.m_SeiteSchnellauslegung1

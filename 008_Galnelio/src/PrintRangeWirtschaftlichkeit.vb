@@ -365,6 +365,29 @@ Public Class PrintRangeWirtschaftlichkeit
     ''' The page counters and the credit counter start at 0. The table and diagram panels are filled
     ''' from the project before any page is drawn.
     ''' </summary>
+    ''' <summary>
+    ''' Der Bereich mit dem Wirtschaftlichkeitsprojekt und den gewählten Teilen: Eingabeprotokoll
+    ''' (Übersicht), Finanz-, Liquiditäts- und Erfolgsplan und alle Diagramme. Die Seiten stehen
+    ''' erst nach reset() fest.
+    ''' </summary>
+    Public Sub New(ByVal p_schwarzWeiss As Boolean, ByVal p_WirtProjekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt, ByVal p_Eingabeprotokoll As Boolean, ByVal p_Finanzplan As Boolean, ByVal p_Liquiditaetsplan As Boolean, ByVal p_Erfolgsplan As Boolean, ByVal p_Diagramme As Boolean)
+        m_schwarzWeiss = p_schwarzWeiss
+        m_WirtProjekt = p_WirtProjekt
+        m_OverviewLongVorgabe = p_Eingabeprotokoll
+        m_PlanFinanceVorgabe = p_Finanzplan
+        m_PlanLiquiditVorgabe = p_Liquiditaetsplan
+        m_PlanResultVorgabe = p_Erfolgsplan
+        m_DiagramLiquidityVorgabe = p_Diagramme
+        m_DiagramFixedCapitalVorgabe = p_Diagramme
+        m_DiagramCashFlowVorgabe = p_Diagramme
+        m_DiagramCreditVorgabe = p_Diagramme
+        m_DiagramTaxVorgabe = p_Diagramme
+        m_DiagramDepreciationVorgabe = p_Diagramme
+        m_DiagramCashFlowDetailVorgabe = p_Diagramme
+        m_DiagramErloeseUndEinsparungenVorgabe = p_Diagramme
+        m_DiagramDirektverbrauchVorgabe = p_Diagramme
+    End Sub
+
     Public Overrides Sub reset()
 
         m_PageCountPlanResult = 0

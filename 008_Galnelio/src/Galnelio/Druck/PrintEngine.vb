@@ -180,6 +180,13 @@ Namespace Galnelio.Druck
       m_ListPageRanges.Add(p_PrintRange)
     End Sub
 
+    Public Sub addPrintRage(ByVal p_PrintRanges() As PrintRange)
+      If p_PrintRanges Is Nothing Then Return
+      For Each range As PrintRange In p_PrintRanges
+        addPrintRage(range)
+      Next
+    End Sub
+
     Public Sub setPrintRange(ByVal p_PrintRanges() As PrintRange)
       m_ListPageRanges.Clear()
       For Each range As PrintRange In p_PrintRanges
@@ -263,18 +270,13 @@ Namespace Galnelio.Druck
       m_currentPage = m_currentPage + 1
       m_currentPageInRange = m_currentPageInRange + 1
 
-      Dim seiteGedruckt As Boolean = range.print()
-      If seiteGedruckt AndAlso range.shouldPrintInformationOnTheLeftBottom() Then
+      ' Ob weitere Seiten folgen, meldet der Bereich über hasMorePages, nicht über print().
+      range.print()
+      If range.shouldPrintInformationOnTheLeftBottom() Then
         printInformationOnLeftBottom(Nothing, range.addInformationOnTheLeftBottom())
       End If
       m_g.ResetTransform()
 
-      ' Ein Bereich, der keine Seite mehr liefert, obwohl er Seiten meldet, wird beendet.
-      If Not seiteGedruckt Then
-        m_indexRange = m_indexRange + 1
-        m_currentPageInRange = 0
-        If m_indexRange < m_ListPageRanges.Count Then m_ListPageRanges(m_indexRange).reset()
-      End If
       sucheBereichMitSeiten()
       Return hatNochSeiten()
     End Function
