@@ -25,7 +25,7 @@ Namespace Galnelio.Typ
       STARFIX_III = New GestellsystemArt(My.Resources.GestellsystemArt_Starfix3)
       CIS35 = New GestellsystemArt(My.Resources.GestellsystemArt_CIS35)
       SOLO05 = New GestellsystemArt(My.Resources.GestellsystemArt_SOLO05)
-      funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+      funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
     End Sub
 
     Public Sub New()
