@@ -15,6 +15,9 @@ Public Class PrintRangeWirtschaftlichkeit
 
 #Region "Private Variablen"
 
+    ''' <summary>Teil der Textschlüssel dieses Ausdrucks: Nummer, _, dann dieser Abschnitt.</summary>
+    Private Const wtp_section_separator As String = "wtp"
+
     ''' <summary>
     ''' These are the per-section page counts that are handed to the multiple-print calls in
     ''' print().
@@ -483,7 +486,7 @@ Public Class PrintRangeWirtschaftlichkeit
     Private Function drucke_Wirtschaftlichkeit_PlanFinance(ByVal p_printingArea As RectangleF) As Boolean
 
         If m_schwarzWeiss Then
-            m_table = TableFactory.CreatePrintTable(TableColor.COLOR_GRAY)
+            m_table = TableFactory.CreatePrintTable(TableColor.Gray)
         Else
             m_table = TableFactory.CreatePrintTable(Galnelio.Wirtschaftlichkeit.InitKlasse.Init.FarbeFinanzplan())
         End If
@@ -498,7 +501,7 @@ Public Class PrintRangeWirtschaftlichkeit
     Private Function drucke_Wirtschaftlichkeit_PlanResult(ByVal p_printingArea As RectangleF) As Boolean
 
         If m_schwarzWeiss Then
-            m_table = TableFactory.CreatePrintTable(TableColor.COLOR_GRAY)
+            m_table = TableFactory.CreatePrintTable(TableColor.Gray)
         Else
             m_table = TableFactory.CreatePrintTable(Galnelio.Wirtschaftlichkeit.InitKlasse.Init.FarbeErfolgsrechnung())
         End If
@@ -514,7 +517,7 @@ Public Class PrintRangeWirtschaftlichkeit
     Private Function drucke_Wirtschaftlichkeit_PlanLiquidity(ByVal p_printingArea As RectangleF) As Boolean
 
         If m_schwarzWeiss Then
-            m_table = TableFactory.CreatePrintTable(TableColor.COLOR_GRAY)
+            m_table = TableFactory.CreatePrintTable(TableColor.Gray)
         Else
             m_table = TableFactory.CreatePrintTable(Galnelio.Wirtschaftlichkeit.InitKlasse.Init.FarbeLiquiditaetsplan())
         End If

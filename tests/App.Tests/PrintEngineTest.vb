@@ -37,7 +37,7 @@ Public Class PrintEngineTest
             Dim area As RectangleF = Engine.doPrintFrame(True, True)
             Dim font As New Font(FontFamily.GenericSansSerif, 10)
             m_seite = m_seite + 1
-            SeitenanzahlBeimDruck = Engine.getCountPages()
+            SeitenanzahlBeimDruck = Engine.TotalPages
             ErsteSeiteImBereich.Add(Engine.isCurrentPageFirstPageInRage())
             Engine.doPrintText("Seite " & m_seite, font, New RectangleF(area.X, area.Y, area.Width, 10), PrintEngine.Alignment.LinksOben)
             For zeile As Integer = 0 To 2

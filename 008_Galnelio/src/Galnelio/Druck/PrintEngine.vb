@@ -206,9 +206,14 @@ Namespace Galnelio.Druck
       Return m_currentPageInRange = 1
     End Function
 
-    Public Function getCountPages() As Integer
-      Return m_countPages
-    End Function
+    ''' <summary>
+    ''' Anzahl aller Seiten des Auftrags (vor dem Druck gezählt).
+    ''' </summary>
+    Public ReadOnly Property TotalPages() As Integer
+      Get
+        Return m_countPages
+      End Get
+    End Property
 
     Protected Sub substractCurrentPage()
       m_currentPage = m_currentPage - 1

@@ -32,6 +32,13 @@ Namespace Galnelio.Helper
             Return p_Zahl
         End Function
 
+        ''' <summary>
+        ''' Die Zahl ohne Nachkommastellen, mit Tausendertrennzeichen der aktuellen Kultur.
+        ''' </summary>
+        Public Shared Function Format0Dezimal(ByVal p_Zahl As Decimal) As String
+            Return p_Zahl.ToString("N0")
+        End Function
+
     End Class
 
 End Namespace

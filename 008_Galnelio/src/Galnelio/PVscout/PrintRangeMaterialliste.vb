@@ -177,7 +177,7 @@ Public Class PrintRangeMaterialliste
         y += 1
 
         'Seitenangabe
-        PrintEngine.doPrintText(String.Format(Global.PVscout.Sprache.Sprache.getText(""), PrintEngine.getCurrentPageInRage(), TotalPages), m_fontArial10Regular, Drawing.Brushes.Black, New Drawing.RectangleF(p_printingArea.Left, y + 1, p_printingArea.Width, 10), Druck.PrintEngine.Alignment.Middle)
+        PrintEngine.doPrintText(String.Format(Global.PVscout.Sprache.Sprache.getText(""), PrintEngine.getCurrentPageInRage(), PrintEngine.TotalPages), m_fontArial10Regular, Drawing.Brushes.Black, New Drawing.RectangleF(p_printingArea.Left, y + 1, p_printingArea.Width, 10), Druck.PrintEngine.Alignment.Middle)
         ' Leaves space for the page-number line before the header.
         y += 10
 
@@ -366,7 +366,7 @@ Public Class PrintRangeMaterialliste
             If (g_projekt IsNot Nothing) AndAlso (ModPVscout.getDach(0) IsNot Nothing) AndAlso (ModPVscout.getDach(0).Gestellsystem IsNot Nothing) Then
 
                 ' The hint is skipped for the inverter version and for Velterex mounting systems.
-                If (ModMelvaToLizenz.isWechselrichterVersion() = False) AndAlso Not (TypeOf ModPVscout.getDach(0).Gestellsystem Is Global.PVscout.BaseGestellsystem.Velterex) Then
+                If (ModMelvaToLizenz.isWechselrichterVersion() = False) AndAlso Not (TypeOf ModPVscout.getDach(0).Gestellsystem Is WelroNo.BaseGestellsystem.Velterex) Then
                     textHinweis = PrintEngine.getText("")
 
                     ' The hint is printed 2.5 below the footer text line, red in color and gray in
