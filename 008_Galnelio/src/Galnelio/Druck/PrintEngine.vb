@@ -632,6 +632,30 @@ Namespace Galnelio.Druck
       m_g.FillPolygon(p_brush, p_points)
     End Sub
 
+    Public Sub doPrintCurve(ByVal p_pen As Pen, ByVal p_points() As PointF)
+      If m_g Is Nothing OrElse p_points Is Nothing OrElse p_points.Length < 2 Then Return
+      m_g.DrawCurve(p_pen, p_points)
+    End Sub
+
+    Public Sub DrawPath(ByVal p_pen As Pen, ByVal p_path As GraphicsPath)
+      If m_g Is Nothing OrElse p_path Is Nothing Then Return
+      m_g.DrawPath(p_pen, p_path)
+    End Sub
+
+    Public Sub FillPath(ByVal p_brush As Brush, ByVal p_path As GraphicsPath)
+      If m_g Is Nothing OrElse p_path Is Nothing Then Return
+      m_g.FillPath(p_brush, p_path)
+    End Sub
+
+    Public Sub FillRegion(ByVal p_brush As Brush, ByVal p_region As Region)
+      If m_g Is Nothing OrElse p_region Is Nothing Then Return
+      m_g.FillRegion(p_brush, p_region)
+    End Sub
+
+    Public Sub doPrintRegion(ByVal p_brush As Brush, ByVal p_region As Region)
+      FillRegion(p_brush, p_region)
+    End Sub
+
     ''' <summary>
     ''' Zeichnet das Bild in das Rechteck (mm), Seitenverhältnis gewahrt, nach der Lage ausgerichtet
     ''' und um p_Drehung Grad um die Mitte gedreht.

@@ -39,6 +39,13 @@ Namespace Galnelio.Helper
             Return p_Zahl.ToString("N0")
         End Function
 
+        ''' <summary>
+        ''' Die Zahl mit zwei Nachkommastellen, mit Tausendertrennzeichen der aktuellen Kultur.
+        ''' </summary>
+        Public Shared Function Format2Dezimal(ByVal p_Zahl As Decimal) As String
+            Return p_Zahl.ToString("N2")
+        End Function
+
     End Class
 
 End Namespace
