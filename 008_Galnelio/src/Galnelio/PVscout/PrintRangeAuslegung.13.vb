@@ -32,7 +32,7 @@ Partial Public Class PrintRangeAuslegung
         lWidth = lAreaWidth / 2
 
         'Berechnen
-        lHeight = Report.getHeight(True, p_printingArea, Report.LANG("DCFreischalter"))
+        lHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("DCFreischalter"))
         ' The separator height comes from measuring the heading text, so the separator always fits
         ' the translated label.
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
@@ -40,12 +40,12 @@ Partial Public Class PrintRangeAuslegung
         ' Artikel must implement IFreischalter and also cast to Artikel.Freischalter for the
         ' rating rows, otherwise the casts throw.
         With CType(p_dcFreischalter.Artikel, Galnelio.Interface.Elektrik.IFreischalter)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("DCFreischalter"), .Bezeichnung, lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("DCFreischalter"), .Bezeichnung, lWidth, "", 0)
             ' Each row's returned area is passed into the next call, so the call order here is the
             ' printed row order.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).Bemessungsstrom & " " & Report.LANG("Ampere"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Routeranzahl"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).RouterCount & " " & Report.LANG("Stueck"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Schaltvermoegen") & " " & Report.LANG("Einheit"), CStr(.Schaltvermoegen), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).Bemessungsstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Routeranzahl"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).RouterCount & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Schaltvermoegen") & " " & PrintEngine.getText("Einheit"), CStr(.Schaltvermoegen), lWidth, "", 0)
 
             ' The connection row is printed only for the first entry in Anschluss.GetAll() that
             ' equals the article's connection.
@@ -55,17 +55,17 @@ Partial Public Class PrintRangeAuslegung
                 ' every entry.
                 If .Anschluss Is Nothing Then Exit For
                 If lMergeBank.Equals(.Anschluss) Then
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Anschluss"), lMergeBank.ToString, lWidth, "", 0)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Anschluss"), lMergeBank.ToString, lWidth, "", 0)
                     Exit For
                 End If
             Next
 
             ' A limit row is printed only when the value is neither "0" nor empty.
             If .MaxSpannung <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.MaxSpannung)) Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Spannung") & " " & Report.LANG("Maximum"), CStr(.MaxSpannung), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Spannung") & " " & PrintEngine.getText("Maximum"), CStr(.MaxSpannung), lWidth, "", 0)
             End If
             If .MaxStrom <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.MaxStrom)) Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Strom") & " " & Report.LANG("Maximum"), CStr(.MaxStrom), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Strom") & " " & PrintEngine.getText("Maximum"), CStr(.MaxStrom), lWidth, "", 0)
             End If
         End With
 
@@ -77,7 +77,7 @@ Partial Public Class PrintRangeAuslegung
     ''' </summary>
     Private Function druckeVerschaltungModulverteiler2Information(ByVal p_printingArea As RectangleF, ByVal p_modulverteiler As Galnelio.Auslegung.Stufe.Modulverteiler, ByVal p_half As Boolean, ByVal p_right As Boolean) As RectangleF
         Dim lHeight As Single
-        lHeight = Report.getHeight(True, p_printingArea, Report.LANG("Modulverteiler2"))
+        lHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("Modulverteiler2"))
 
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
 
@@ -91,7 +91,7 @@ Partial Public Class PrintRangeAuslegung
     ''' </summary>
     Private Function druckeVerschaltungModulverteiler1Information(ByVal p_printingArea As RectangleF, ByVal p_modulverteiler As Galnelio.Auslegung.Stufe.Modulverteiler, ByVal p_half As Boolean, ByVal p_right As Boolean) As RectangleF
         Dim lHeight As Single
-        lHeight = Report.getHeight(True, p_printingArea, Report.LANG("Modulverteiler1"))
+        lHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("Modulverteiler1"))
 
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
 
@@ -116,25 +116,25 @@ Partial Public Class PrintRangeAuslegung
         ' Artikel must implement IModulverteiler and also cast to Artikel.Modulverteiler,
         ' otherwise the rating casts throw.
         With CType(p_modulverteiler.Artikel, Galnelio.Interface.Elektrik.IModulverteiler)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Modulverteiler"), .Bezeichnung, lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Nennstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Nennstrom & " " & Report.LANG("Ampere"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Eingang"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Eingaenge & " " & Report.LANG("Stueck"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Kurzschlussstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Kurzschlussstrom & " " & Report.LANG("Ampere"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Modulverteiler"), .Bezeichnung, lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Nennstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Nennstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Eingang"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Eingaenge & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Kurzschlussstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Kurzschlussstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
 
             lMppMergeBankIterator = CType(Galnelio.Typ.Anschluss.GetAll(), Galnelio.Typ.Anschluss())
             For Each lMergeBank In lMppMergeBankIterator
                 If .Anschluss IsNot Nothing Then
                     If lMergeBank.Equals(.Anschluss) Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("MergeBank"), .Anschluss.ToString, lWidth, "", 0)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("MergeBank"), .Anschluss.ToString, lWidth, "", 0)
                     End If
                 End If
             Next
 
             ' The overvoltage protection row is always printed, as yes or no.
             If .Ueberspannungsschutz Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Ueberspannungsschutz"), Report.LANG("Ja"), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Ueberspannungsschutz"), PrintEngine.getText("Ja"), lWidth, "", 0)
             Else
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Ueberspannungsschutz"), Report.LANG("Nein"), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Ueberspannungsschutz"), PrintEngine.getText("Nein"), lWidth, "", 0)
             End If
         End With
 
@@ -157,20 +157,20 @@ Partial Public Class PrintRangeAuslegung
         lWidth = lAreaWidth / 2
 
         'Berechnen
-        lHeight = Report.getHeight(True, p_printingArea, Report.LANG("Ystecker"))
+        lHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("Ystecker"))
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
 
         ' The stage's Anschluss must be a Verbindung, or this cast throws.
         lYstecker = CType(p_yStecker.Anschluss, Galnelio.Artikel.Verbindung)
 
         With lYstecker
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Ystecker"), .Bezeichnung, lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Ystecker"), .Bezeichnung, lWidth, "", 0)
 
             lMppMergeBankIterator = CType(Galnelio.Typ.Anschluss.GetAll(), Galnelio.Typ.Anschluss())
             For Each lMergeBank In lMppMergeBankIterator
                 If .Anschluss Is Nothing Then Exit For
                 If lMergeBank.Equals(.Anschluss) Then
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("MergeBank"), lMergeBank.ToString, lWidth, "", 0)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("MergeBank"), lMergeBank.ToString, lWidth, "", 0)
                     Exit For
                 End If
             Next
@@ -178,10 +178,10 @@ Partial Public Class PrintRangeAuslegung
             ' Length and cross-section rows are printed only when the value is not "0", not empty
             ' and below 999.
             If .Laenge <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.Laenge)) AndAlso .Laenge < 999 Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Laenge") & " " & Report.LANG("Maximum"), CStr(.Laenge), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Laenge") & " " & PrintEngine.getText("Maximum"), CStr(.Laenge), lWidth, "", 0)
             End If
             If .Querschnitt <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.Querschnitt)) AndAlso .Querschnitt < 999 Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, Report.LANG("Querschnitt") & " " & Report.LANG("Maximum"), CStr(.Querschnitt), lWidth, "", 0)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Querschnitt") & " " & PrintEngine.getText("Maximum"), CStr(.Querschnitt), lWidth, "", 0)
             End If
         End With
 

@@ -21,7 +21,7 @@ Partial Public Class PrintRangeZusammenfassung
         Dim height As Single
         Dim breite As Single
 
-        height = PrintHelper.druckeUeberschrift(True, p_printingArea, PrintHelper.getDefaultTranslation(Language.ProjectDataHeadline))
+        height = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.ProjectDataHeadline))
         p_printingArea = verschiebeBereich(p_printingArea, 0, height)
         ' Keys take the left half of the area, values the rest.
         breite = p_printingArea.Width / 2
@@ -30,34 +30,34 @@ Partial Public Class PrintRangeZusammenfassung
         ' its layout.
         If m_Projektdaten IsNot Nothing Then
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.ProjectNumberFieldName) & ":", m_Projektdaten.Projektnummer, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ProjectNumberFieldName) & ":", m_Projektdaten.Projektnummer, breite, "", 0, False)
 
             ' With project data, the version row is left out when no version is set.
             If m_Projektdaten.pvScoutVersion IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.VersionPvScoutFieldName) & ":", m_Projektdaten.pvScoutVersion.ToString(), breite, "", 0, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.VersionPvScoutFieldName) & ":", m_Projektdaten.pvScoutVersion.ToString(), breite, "", 0, False)
             End If
 
             p_printingArea = druckeKontaktdaten(p_printingArea, m_Projektdaten, False)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.OfferNumberFieldName) & ":", m_Projektdaten.Angebotsnummer, breite, "", 0, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.CalculationVersionFieldName) & ":", m_Projektdaten.Berechnungsversion, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.OfferNumberFieldName) & ":", m_Projektdaten.Angebotsnummer, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.CalculationVersionFieldName) & ":", m_Projektdaten.Berechnungsversion, breite, "", 0, False)
 
         Else
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.ProjectNumberFieldName) & ":", String.Empty, breite, "", 0, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.VersionPvScoutFieldName) & ":", String.Empty, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ProjectNumberFieldName) & ":", String.Empty, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.VersionPvScoutFieldName) & ":", String.Empty, breite, "", 0, False)
 
             p_printingArea = druckeKontaktdaten(p_printingArea, m_Projektdaten, False)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.OfferNumberFieldName) & ":", String.Empty, breite, "", 0, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.CalculationVersionFieldName) & ":", String.Empty, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.OfferNumberFieldName) & ":", String.Empty, breite, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.CalculationVersionFieldName) & ":", String.Empty, breite, "", 0, False)
 
         End If
 
         '
         'Datum
         '
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.DateFieldName) & ":", Date.Now.Date.ToString(PrintHelper.getDefaultTranslation(Language.DateFormat)), breite, String.Empty, 0, False)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.DateFieldName) & ":", Date.Now.Date.ToString(PrintEngine.getText(Language.DateFormat)), breite, String.Empty, 0, False)
 
         Return p_printingArea
     End Function
@@ -66,7 +66,7 @@ Partial Public Class PrintRangeZusammenfassung
     Private Function druckeKundendaten(ByVal p_printingArea As RectangleF) As RectangleF
         Dim height As Single
 
-        height = PrintHelper.druckeUeberschrift(True, p_printingArea, PrintHelper.getDefaultTranslation(Language.CustomerDataHeadline))
+        height = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.CustomerDataHeadline))
         p_printingArea = verschiebeBereich(p_printingArea, 0, height)
 
         p_printingArea = druckeKontaktdaten(p_printingArea, m_Kundendaten, True)
@@ -81,7 +81,7 @@ Partial Public Class PrintRangeZusammenfassung
         Dim breite As Single
 
         'blitzschutz
-        hoehe = PrintHelper.druckeUeberschrift(True, p_printingArea, PrintHelper.getDefaultTranslation(Language.LightningProtectionHeadline))
+        hoehe = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.LightningProtectionHeadline))
         ' hoehe is an Object and must be converted before shifting the area.
         p_printingArea = verschiebeBereich(p_printingArea, 0, CSng(hoehe))
 
@@ -96,13 +96,13 @@ Partial Public Class PrintRangeZusammenfassung
                 ' without external protection still leads to the "no lightning protection" line.
                 If m_Projektdaten.AeussererBlitzschutz Then
                     blitzschutzGedruckt = True
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.InternalLightningProtection), CStr(PrintHelper.getDefaultTranslation(IIf(m_Projektdaten.InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.ExternalLightningProtection), CStr(PrintHelper.getDefaultTranslation(IIf(m_Projektdaten.AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.InternalLightningProtection), CStr(PrintEngine.getText(IIf(m_Projektdaten.InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ExternalLightningProtection), CStr(PrintEngine.getText(IIf(m_Projektdaten.AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
                 End If
 
                 If m_Projektdaten.InnererBlitzschutz Then
                     ' Yes only for internal protection without external protection.
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.SeparationDistance), CStr(PrintHelper.getDefaultTranslation(IIf(Not m_Projektdaten.AeussererBlitzschutz AndAlso m_Projektdaten.InnererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.SeparationDistance), CStr(PrintEngine.getText(IIf(Not m_Projektdaten.AeussererBlitzschutz AndAlso m_Projektdaten.InnererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
                 End If
 
             End If
@@ -125,16 +125,16 @@ Partial Public Class PrintRangeZusammenfassung
 
                 If m_DDZ(blitzschutzindex).AeussererBlitzschutz OrElse m_DDZ(blitzschutzindex).InnererBlitzschutz Then
 
-                    hoehe = PrintHelper.druckeUeberschrift(True, p_printingArea, PrintHelper.getDefaultTranslation(Language.Roof) & text)
+                    hoehe = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.Roof) & text)
                     p_printingArea = verschiebeBereich(p_printingArea, 0, CSng(hoehe))
 
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.ExternalLightningProtection), CStr(PrintHelper.getDefaultTranslation(IIf(m_DDZ(blitzschutzindex).AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ExternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
 
                     If m_DDZ(blitzschutzindex).AeussererBlitzschutz Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.InternalLightningProtection), CStr(PrintHelper.getDefaultTranslation(IIf(m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.InternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
                     End If
 
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.SeparationDistance), CStr(PrintHelper.getDefaultTranslation(IIf(Not m_DDZ(blitzschutzindex).AeussererBlitzschutz AndAlso m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.SeparationDistance), CStr(PrintEngine.getText(IIf(Not m_DDZ(blitzschutzindex).AeussererBlitzschutz AndAlso m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
 
                     blitzschutzGedruckt = True
 
@@ -162,7 +162,7 @@ Partial Public Class PrintRangeZusammenfassung
         ' current page.
         If Not blitzschutzGedruckt Then
             ' There is no value, so the text uses the full width.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintHelper.getDefaultTranslation(Language.NoLightningProtection), String.Empty, p_printingArea.Width, "", 0, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.NoLightningProtection), String.Empty, p_printingArea.Width, "", 0, False)
         End If
 
         m_seitenFertig = True
@@ -173,7 +173,7 @@ Partial Public Class PrintRangeZusammenfassung
     Private Function druckeAnwenderdaten(ByVal p_printingArea As RectangleF) As RectangleF
         Dim height As Single
 
-        height = PrintHelper.druckeUeberschrift(True, p_printingArea, PrintHelper.getDefaultTranslation(Language.UserDataHeadline))
+        height = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.UserDataHeadline))
         p_printingArea = verschiebeBereich(p_printingArea, 0, height)
 
         p_printingArea = druckeAnwender(p_printingArea, m_Anwenderdaten)

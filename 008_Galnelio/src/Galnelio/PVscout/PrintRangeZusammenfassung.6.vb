@@ -36,51 +36,51 @@ Partial Public Class PrintRangeZusammenfassung
 
         ' Values start at half the page width, so labels get the left half.
         x_pos_Right = p_printingArea.Width / 2
-        x_pos_Left = FormCAD.getEigenanteilatx_abs(True, p_printingArea, FormCAD.getString(009))
+        x_pos_Left = FormCAD.getEigenanteilatx_abs(True, p_printingArea, PrintEngine.getText(009))
         p_printingArea = doPrintLine(p_printingArea, 0.0F, x_pos_Left)
 
         ' Without a location, the same labels are still printed with empty values so the section
         ' keeps its rows.
         If m_Standort Is Nothing Then
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(010) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(078) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(176) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(177) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(178) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(052) & "", String.Empty, x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(007) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(010) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(078) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(176) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(177) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(178) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(052) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(007) & "", String.Empty, x_pos_Right, "", 0.0F, False)
         Else
             standortliste = g_StandortListe
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(010) & "", standortliste.getValueByName(CStr(m_Standort.Land)), x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(078) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland)), x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(176) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland), CStr(m_Standort.Region)), x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(177) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland), CStr(m_Standort.Region), CStr(m_Standort.Ort)), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(010) & "", standortliste.getValueByName(CStr(m_Standort.Land)), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(078) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland)), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(176) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland), CStr(m_Standort.Region)), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(177) & "", standortliste.getValueByName(CStr(m_Standort.Land), CStr(m_Standort.Bundesland), CStr(m_Standort.Region), CStr(m_Standort.Ort)), x_pos_Right, "", 0.0F, False)
 
             If m_Standort.Gemeinde Is Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(178) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(178) & "", String.Empty, x_pos_Right, "", 0.0F, False)
             Else
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(178) & "", m_Standort.Gemeinde.ToString(), x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(178) & "", m_Standort.Gemeinde.ToString(), x_pos_Right, "", 0.0F, False)
             End If
 
             ' Math.Round on a Decimal with no mode rounds half to even, so 2.5 km prints as 2 and
             ' 3.5 km as 4.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(052) & "", CStr(Math.Round(CDec(m_Standort.Kuestenentfernung_km))) & "", x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(052) & "", CStr(Math.Round(CDec(m_Standort.Kuestenentfernung_km))) & "", x_pos_Right, "", 0.0F, False)
 
             'Eine abweichende Höhe über NN wird nur ausgegeben, wenn sie gültig ist
             If Not String.IsNullOrEmpty(CStr(m_StandortHoeheNN_m)) And m_StandortHoeheNN_m > -3000 AndAlso m_StandortHoeheNN_m <> m_Standort.HoeheNN_m Then
                 ' Printed under its own label instead of the location's stored height.
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(020) & "", CStr(m_StandortHoeheNN_m) & "", x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(020) & "", CStr(m_StandortHoeheNN_m) & "", x_pos_Right, "", 0.0F, False)
             Else
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(007) & "", CStr(m_Standort.HoeheNN_m) & "", x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(007) & "", CStr(m_Standort.HoeheNN_m) & "", x_pos_Right, "", 0.0F, False)
             End If
         End If
 
         ' Only the first roof decides whether the project's preset snow and wind loads are printed
         ' instead of calculated ones.
         If TypeOf m_DDZ(0).getOrigin Is Velterex AndAlso g_projekt.LastenVorgegeben Then
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(021) & "", CStr(g_projekt.Schneelast_kN_m2), x_pos_Right, "", 0.0F, False)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(022) & "", CStr(g_projekt.Windlast_kN_m2), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(021) & "", CStr(g_projekt.Schneelast_kN_m2), x_pos_Right, "", 0.0F, False)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(022) & "", CStr(g_projekt.Windlast_kN_m2), x_pos_Right, "", 0.0F, False)
         Else
             ' Item1 is the snow load on the ground and Item2 the wind load, both taken from the
             ' first roof and used for the zone rows below.
@@ -97,11 +97,11 @@ Partial Public Class PrintRangeZusammenfassung
 
             If m_Schneelastzone IsNot Nothing Then
                 ' The value is rounded to two decimals, half to even, so 0.845 prints as 0.84.
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(023) & "", m_Schneelastzone.ToString() & "" & CStr(Math.Round(loadToGroundAndWind.Item1, 2)) & "", x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(023) & "", m_Schneelastzone.ToString() & "" & CStr(Math.Round(loadToGroundAndWind.Item1, 2)) & "", x_pos_Right, "", 0.0F, False)
             Else
                 ' Without a snow load zone, a different label is printed with no value. The wind
                 ' row below keeps its label in both cases.
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(024) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(024) & "", String.Empty, x_pos_Right, "", 0.0F, False)
             End If
 
             ' Lasten je Dach
@@ -113,16 +113,16 @@ Partial Public Class PrintRangeZusammenfassung
                     If This IsNot Nothing Then
                         lastAllgemein = New LastberechnungAllgemein(une, oStandort, This, True, False)
                         If lastAllgemein IsNot Nothing Then
-                            p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(333) & "" & moDDZ.Bezeichnung & "", CStr(Math.Round(lastAllgemein.Gesamtlast_kN_m2, 2)) & "", x_pos_Right, "", 0.0F, False)
+                            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(333) & "" & moDDZ.Bezeichnung & "", CStr(Math.Round(lastAllgemein.Gesamtlast_kN_m2, 2)) & "", x_pos_Right, "", 0.0F, False)
                         End If
                     End If
                 Next
             End If
 
             If m_Windlastzone IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(006) & "", m_Windlastzone.ToString() & "" & CStr(Math.Round(loadToGroundAndWind.Item2, 2)) & "", x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(006) & "", m_Windlastzone.ToString() & "" & CStr(Math.Round(loadToGroundAndWind.Item2, 2)) & "", x_pos_Right, "", 0.0F, False)
             Else
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(006) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(006) & "", String.Empty, x_pos_Right, "", 0.0F, False)
             End If
         End If
 
@@ -132,7 +132,7 @@ Partial Public Class PrintRangeZusammenfassung
         ' roof sets the flag for one shared fallback row.
         For Each bdbeh In m_DDZ
             If TypeOf bdbeh.getOrigin Is Velterex AndAlso DirectCast(bdbeh.getOrigin, Velterex).Gelaendekategorie IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(325) & "", DirectCast(bdbeh.getOrigin, Velterex).Gelaendekategorie.ToString(), x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", DirectCast(bdbeh.getOrigin, Velterex).Gelaendekategorie.ToString(), x_pos_Right, "", 0.0F, False)
             Else
                 kategorieFehlt = True
             End If
@@ -142,9 +142,9 @@ Partial Public Class PrintRangeZusammenfassung
         ' the project has no category either.
         If kategorieFehlt Then
             If m_GelaendeKategorie IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(325) & "", m_GelaendeKategorie.ToString(), x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", m_GelaendeKategorie.ToString(), x_pos_Right, "", 0.0F, False)
             Else
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(325) & "", String.Empty, x_pos_Right, "", 0.0F, False)
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", String.Empty, x_pos_Right, "", 0.0F, False)
             End If
         End If
 
@@ -155,31 +155,31 @@ Partial Public Class PrintRangeZusammenfassung
             If TypeOf DDZ.getOrigin Is Velterex Then
                 moVelterex = DirectCast(DDZ.getOrigin, Velterex)
                 If moVelterex.Topologie IsNot Nothing Then
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(725), moVelterex.Topologie.ToString(), x_pos_Right, "", 0.0F, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(725), moVelterex.Topologie.ToString(), x_pos_Right, "", 0.0F, False)
                     moVelterexTopologie = DirectCast(moVelterex.Topologie, Topologie)
 
                     ' Topology 1 prints beam grid, cross offset and x offset.
                     If moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_1 Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(401), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(402), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(404), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(401), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(402), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(404), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
                     ElseIf moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_2 OrElse moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_21 OrElse moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_22 Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(401), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(402), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(405), CStr(moVelterex.CProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(406), CStr(moVelterex.HProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(404), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(401), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(402), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(405), CStr(moVelterex.CProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(406), CStr(moVelterex.HProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(404), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
                     ElseIf moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_3 Then
                         ' Topology 3 uses its own label set. It also adds the slot widths and the
                         ' area surcharge factor.
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(407), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(408), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(409), CStr(moVelterex.CProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(410), CStr(moVelterex.HProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(411), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(412), CStr(moVelterex.CProfilSchlitzbreite_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(413), CStr(moVelterex.HProfilSchlitzbreite_mm), x_pos_Right, "", 0.0F, False)
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(767), CStr(moVelterex.Flaechenzuschlagsfaktor), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(407), CStr(moVelterex.Balkenraster_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(408), CStr(moVelterex.Versatz_quer_U_Pitch_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(409), CStr(moVelterex.CProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(410), CStr(moVelterex.HProfilStegdicke_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(411), CStr(moVelterex.Versatz_x_Look2Verlauf_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(412), CStr(moVelterex.CProfilSchlitzbreite_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(413), CStr(moVelterex.HProfilSchlitzbreite_mm), x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(767), CStr(moVelterex.Flaechenzuschlagsfaktor), x_pos_Right, "", 0.0F, False)
                     End If
                 End If
             End If
@@ -204,7 +204,7 @@ Partial Public Class PrintRangeZusammenfassung
                         mlozd = New LastberechnungAllgemein(kulturGesamt, auszuwertendeStandortdaten, DDD, True, False)
                     End If
                     If mlozd IsNot Nothing Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, FormCAD.getString(907) & "", mlozd.Ergebnistext, x_pos_Right, "", 0.0F, False)
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(907) & "", mlozd.Ergebnistext, x_pos_Right, "", 0.0F, False)
                     End If
                 Catch ex As Exception
 
