@@ -1,4 +1,5 @@
 Imports Galnelio.Druck.Dimensioning
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
     Inherits Galnelio.Druck.PrintRangeDachzeichnung
@@ -88,11 +89,11 @@ Partial Public Class PrintRangeDachzeichnung
             abstandMasspfeileSeite = p_offsetFuerMasspfeilUntenUndLinks / (Me.m_anzahlMasspfeileSeite + 1)
 
             'Hauptmaß Höhe rechts neben der Dachzeichnung
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
             ' The extension lines at the top and bottom edges sit 0.25 outside the roof outline
             ' and use zero arrow sizes.
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Down, stift, 0, 0)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Down, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y - abstandPfeil - pathDach.GetBounds().Height * p_faktor), DimensionArrowHeadDirection.Down, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + p_offsetFuerMasspfeilUntenUndLinks, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(ursprung.X, ursprung.Y + abstandPfeil), DimensionArrowHeadDirection.Down, stift, 0, 0)
             hoeheTextDach = Me.Graphics.MeasureString(pathDach.GetBounds().Height.ToString("0"), schrift).Height
             ' The label is the unscaled height rounded to whole units. It sits left of the
             ' dimension line by 70% of the text height.
@@ -103,9 +104,9 @@ Partial Public Class PrintRangeDachzeichnung
             abstandMasspfeileUnten = p_offsetFuerMasspfeilUntenUndLinks / Me.m_anzahlMasspfeileUnten
 
             'Hauptmaß Breite unterhalb der Dachzeichnung
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Left, New PointF(ursprung.X, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
-            Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + abstandPfeil, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X + abstandPfeil, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Left, New PointF(ursprung.X, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X - abstandPfeil - pathDach.GetBounds().Width * p_faktor, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + abstandPfeil, ursprung.Y), DimensionArrowHeadDirection.Left, New PointF(ursprung.X + abstandPfeil, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks), DimensionArrowHeadDirection.Right, stift, 0, 0)
             hoeheTextBreite = Me.Graphics.MeasureString(pathDach.GetBounds().Width.ToString("0"), schrift).Height
             Me.printBeschriftungWagrecht(ursprung.X - pathDach.GetBounds().Width * p_faktor, CSng(ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - hoeheTextBreite * kleinererFaktorFuerLinieAnDerGrafikEnddeckeReinExtends), pathDach.GetBounds().Width.ToString("0"), schrift, pathDach.GetBounds().Width * p_faktor, hoeheTextBreite, "")
 
@@ -113,7 +114,7 @@ Partial Public Class PrintRangeDachzeichnung
             abstandPfeil = 0.25F
             ' p_DDZ must be a DatenDachzeichnung here; otherwise TryCast yields Nothing and the
             ' .PfadeVertikal access throws a NullReferenceException.
-            anzahl = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal.Length
+            anzahl = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal.Length
             ' Column counter for the section dimensions. The loop uses columns anzahl down to 2,
             ' and versatz keeps anzahl+1 so the side dimensions start one column further out.
             ' Example: anzahl=4 gives sections in columns 4, 3, 2 and side dimensions from column
@@ -137,11 +138,11 @@ Partial Public Class PrintRangeDachzeichnung
                     zusatzOben = 0.05F
                     zusatzUnten = 0
                 Else
-                    hoeheUnten = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().Y * p_faktor
+                    hoeheUnten = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().Y * p_faktor
                     abstandPfeil = 0.25F
                 End If
 
-                hoeheOben = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(i).GetBounds().Y * p_faktor
+                hoeheOben = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(i).GetBounds().Y * p_faktor
                 punktOben = New PointF(ursprung.X + abstandMasspfeileSeite * position, ursprung.Y - hoeheOben)
                 punktUnten = New PointF(ursprung.X + abstandMasspfeileSeite * position, ursprung.Y - hoeheUnten)
 
@@ -154,12 +155,12 @@ Partial Public Class PrintRangeDachzeichnung
                     punktUnten.Y = tempY
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(punktOben.X, punktOben.Y + abstandPfeil + zusatzOben), DimensionArrowHeadDirection.Up, New PointF(punktUnten.X, punktUnten.Y - abstandPfeil - zusatzUnten), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktOben.X, punktOben.Y + abstandPfeil + zusatzOben), DimensionArrowHeadDirection.Up, New PointF(punktUnten.X, punktUnten.Y - abstandPfeil - zusatzUnten), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Page X of the last vertical path's left edge, where the top extension line ends.
-                endeLinie = ursprung.X - (breiteDach - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().X * p_faktor)
+                endeLinie = ursprung.X - (breiteDach - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeVertikal(anzahl - 1).GetBounds().X * p_faktor)
 
                 If abstandPfeil > 0 Then
-                    Me.Graphics.DrawDimension(stift, New PointF(ursprung.X + abstandMasspfeileSeite * position, punktOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinie, punktOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                    Me.PrintEngine.DrawDimensionArrow(stift, New PointF(ursprung.X + abstandMasspfeileSeite * position, punktOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinie, punktOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
                 End If
 
                 ' The width of the unrounded value sets a minimum label span, so a short section
@@ -194,11 +195,11 @@ Partial Public Class PrintRangeDachzeichnung
                     punktSeiteUnten.Y = tempSeiteY
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y - abstandPfeil), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y + abstandPfeil), DimensionArrowHeadDirection.Up, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y - abstandPfeil), DimensionArrowHeadDirection.Down, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' The extension lines end at the side path's right edge on the page.
                 endeLinieSeite = ursprung.X - (breiteDach - p_DDZ.PfadeSeite(j).GetBounds().Right * p_faktor)
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
-                Me.Graphics.DrawDimension(stift, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteUnten.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteOben.X, punktSeiteOben.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteOben.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(punktSeiteUnten.X, punktSeiteUnten.Y), DimensionArrowHeadDirection.Up, New PointF(endeLinieSeite, punktSeiteUnten.Y), DimensionArrowHeadDirection.Down, stift, 0, 0)
                 breiteTextSeite = Me.Graphics.MeasureString((hoeheSeite / p_faktor).ToString("") & "", schrift).Width
                 hoeheTextSeite = Me.Graphics.MeasureString((hoeheSeite / p_faktor).ToString("") & "", schrift).Height
                 Me.printBeschriftungSenkrecht(CSng(ursprung.X + abstandMasspfeileSeite * versatz - hoeheTextSeite * kleinererFaktorFuerLinieAnDerGrafikEnddeckeReinExtends), ursprung.Y - obenSeite, ((punktSeiteUnten.Y - punktSeiteOben.Y) / p_faktor).ToString("0"), schrift, CInt(Math.Max(hoeheSeite, breiteTextSeite)), CInt(abstandMasspfeilKeyMeasurement * 2 + 2), "")
@@ -209,7 +210,7 @@ Partial Public Class PrintRangeDachzeichnung
             'Maßkette unterhalb der Dachzeichnung
             abstandPfeil = 0.25F
             versatz = 0
-            anzahl = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal.Length
+            anzahl = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal.Length
             position = anzahl + versatz
             zusatzLinks = 0
             abstandRechts = 0
@@ -226,14 +227,14 @@ Partial Public Class PrintRangeDachzeichnung
                     abstandRechts = 0
                     abstandLinks = 0.3F
                 Else
-                    rechtsAbschnitt = breiteDach - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().X * p_faktor
+                    rechtsAbschnitt = breiteDach - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().X * p_faktor
                     abstandPfeil = 0.25F
                     zusatzLinks = 0
                     abstandRechts = 0.55F
                     abstandLinks = 0
                 End If
 
-                linksAbschnitt = TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(reihe - versatz - 1).GetBounds().X * p_faktor
+                linksAbschnitt = TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(reihe - versatz - 1).GetBounds().X * p_faktor
                 ' Rows step up from the main width line by half the spacing. Example: offset 24
                 ' with 3 rows gives spacing 8, so row 3 sits 24-12=12 below the roof and row 1
                 ' sits 20 below it.
@@ -246,16 +247,16 @@ Partial Public Class PrintRangeDachzeichnung
                     posMasspfeileBgRechts.X = tempX
                 End If
 
-                Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - abstandLinks + abstandPfeil + zusatzLinks, posMasspfeileBgLinks.Y), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - abstandRechts, posMasspfeileBgRechts.Y), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgLinks.X - abstandLinks + abstandPfeil + zusatzLinks, posMasspfeileBgLinks.Y), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - abstandRechts, posMasspfeileBgRechts.Y), DimensionArrowHeadDirection.Right, stift, abstandMasspfeilKeyMeasurement, abstandMasspfeilExtension)
                 ' Extension lines run from each dimension row up to the top edge of the last
                 ' horizontal path.
-                fussY = ursprung.Y - TryCast(p_DDZ, PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().Y * p_faktor
+                fussY = ursprung.Y - TryCast(p_DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).PfadeHorizontal(anzahl - 1).GetBounds().Y * p_faktor
                 ' The extension lines use reihe while the dimension uses position. Both are equal
                 ' only because versatz is 0.
-                Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgLinks.X - zusatzLinks, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgLinks.X - zusatzLinks, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
+                Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgLinks.X - zusatzLinks, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgLinks.X - zusatzLinks, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
 
                 If abstandPfeil <> 0 Then
-                    Me.Graphics.DrawDimension(stift, New PointF(posMasspfeileBgRechts.X - 0.3F, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - 0.3F, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
+                    Me.PrintEngine.DrawDimensionArrow(stift, New PointF(posMasspfeileBgRechts.X - 0.3F, ursprung.Y + p_offsetFuerMasspfeilUntenUndLinks - abstandMasspfeileUnten / 2 * reihe), DimensionArrowHeadDirection.Left, New PointF(posMasspfeileBgRechts.X - 0.3F, fussY), DimensionArrowHeadDirection.Right, stift, 0, 0)
                 End If
 
                 groesseText = Me.Graphics.MeasureString(((posMasspfeileBgRechts.X - posMasspfeileBgLinks.X) / p_faktor).ToString("") & "", schrift)
@@ -275,3 +276,4 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 #End Region
 End Class
+End Namespace
