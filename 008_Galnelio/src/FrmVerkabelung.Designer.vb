@@ -164,4 +164,13 @@ Partial Class FrmVerkabelung
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents lvStrings As Galnelio.Controls.ListView
+    Friend WithEvents lblInfo As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblHint As Galnelio.Controls.LabelLanguage
+    Friend WithEvents pnlSettings As System.Windows.Forms.Panel
+    Friend WithEvents tbmInverterCount As Galnelio.Controls.TextBoxMaskedLanguage
+    Friend WithEvents buMaxCombinerboxes As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buInverters As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents cbMaxCombinerboxes As Galnelio.Controls.ComboBox
+    Friend WithEvents cbInverters As Galnelio.Controls.ComboBox
 End Class

@@ -365,5 +365,27 @@ Partial Class UserAuslegungItem
     End Sub
 
 
+    Friend WithEvents LblFussLinks As Galnelio.Controls.Label
+    Friend WithEvents LblItem22_Spalte As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf2 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf3 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf4 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf5 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf6 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LblKopf1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents pbBorList As Galnelio.Controls.PictureBox
+    Friend WithEvents LblItem11 As Galnelio.Controls.Label
+    Friend WithEvents LblItem22_Reihe As Galnelio.Controls.Label
+    Friend WithEvents pbSpalte10 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte9 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte8 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte7 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte6 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte5 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte3 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte4 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte2 As Galnelio.Controls.PictureBox
+    Friend WithEvents pbSpalte1 As Galnelio.Controls.PictureBox
+    Friend WithEvents LblHinweis As Galnelio.Controls.LabelLanguage
 End Class
 End Namespace

@@ -680,6 +680,38 @@ Partial Class UserManuelleNachverschaltung
 
     End Sub
 
+    Friend WithEvents SprachumschaltungInfo1 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo2 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo3 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo4 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo5 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo6 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents GroupBoxLanguage1 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents SprachumschaltungInfo7 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo8 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo9 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo10 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents btnMonteurNachverschaltungReset As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnMonteurNachverschaltung As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents lstModule As Galnelio.Controls.ListView
+    Friend WithEvents btnSucheStringspeicher As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnSucheStringverschaltung As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents lstModuleSortierenNachNachverschaltung As Galnelio.Controls.ListView
+    Friend WithEvents lblModulparameter As Galnelio.Controls.LabelLanguage
+    Friend WithEvents SprachumschaltungInfo11 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo12 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents lblHinweis As Galnelio.Controls.LabelLanguage
+    Friend WithEvents btnSucheStrings As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnNeuStart As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents GroupBoxLanguage2 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents GroupBoxLanguage3 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents SprachumschaltungInfo13 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo14 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo15 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo16 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo17 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents SprachumschaltungInfo18 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
 End Class
 
 End Namespace
