@@ -201,6 +201,37 @@ Namespace Datentypen
             Return data
         End Function
 
+        ' The same values under the names Galnelio.Verschaltung reads them by.
+        Public Property AnzahlStraenge() As Integer
+            Get
+                Return m_AnzStrings
+            End Get
+            Set(ByVal value As Integer)
+                m_AnzStrings = value
+            End Set
+        End Property
+
+        Public Property AnzahlModuleProStrang() As Integer
+            Get
+                Return m_AnzModuleProString
+            End Get
+            Set(ByVal value As Integer)
+                m_AnzModuleProString = value
+            End Set
+        End Property
+
+        Public ReadOnly Property AnzahlModule() As Integer
+            Get
+                Return getAnzahlModule()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlPVModule() As Integer
+            Get
+                Return getAnzahlModule()
+            End Get
+        End Property
+
         Private m_AnzStrings As Integer
         Private m_AnzModuleProString As Integer
         Private m_Mppt As Integer

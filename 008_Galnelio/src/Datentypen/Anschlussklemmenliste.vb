@@ -443,6 +443,81 @@ Namespace Datentypen
 
 #End Region
 
+#Region "Namen der Verschaltung"
+        ' The same operations under the names Galnelio.Verschaltung calls them by.
+
+        ''' <summary>
+        ''' setAnschlussklemme: the wiring fills its terminals through Add.
+        ''' </summary>
+        Public Sub Add(ByVal p_AnzahlAnschlussklemmen As Integer, ByVal p_index As Integer, ByVal p_AnzModuleProString As Integer, ByVal p_AnzStrings As Integer, ByVal p_Mppt As Integer)
+            setAnschlussklemme(p_AnzahlAnschlussklemmen, p_index, p_AnzModuleProString, p_AnzStrings, p_Mppt)
+        End Sub
+
+        ''' <summary>
+        ''' getAnschlussklemme: Nothing for an empty slot or an index outside the list.
+        ''' </summary>
+        Default Public ReadOnly Property Item(ByVal p_index As Integer) As Anschlussklemme
+            Get
+                Return getAnschlussklemme(p_index)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Number of slots, empty ones included (0 without an array).
+        ''' </summary>
+        Public ReadOnly Property Count() As Integer
+            Get
+                If m_arrAnschlussklemmen Is Nothing Then Return 0
+                Return m_arrAnschlussklemmen.Length
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The slots as an array (an empty one without an array, so GetLength works).
+        ''' </summary>
+        Public Function ToArray() As Anschlussklemme()
+            If m_arrAnschlussklemmen Is Nothing Then Return New Anschlussklemme() {}
+            Return m_arrAnschlussklemmen
+        End Function
+
+        Public ReadOnly Property Klemmen() As Anschlussklemme()
+            Get
+                Return getAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlStrings() As Integer
+            Get
+                Return getAnzahlStraenge()
+            End Get
+        End Property
+
+        Public ReadOnly Property StrangAnzahl() As Integer
+            Get
+                Return getAnzahlStraenge()
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator
+            Return ToArray().GetEnumerator()
+        End Function
+        ''' <summary>
+        ''' setAnschlussklemme under the names the calculating methods use for one terminal.
+        ''' </summary>
+        Public Sub setzeAnschluss(ByVal p_AnzahlAnschlussklemmen As Integer, ByVal p_index As Integer, ByVal p_AnzModuleProString As Integer, ByVal p_AnzStrings As Integer, ByVal p_Mppt As Integer)
+            setAnschlussklemme(p_AnzahlAnschlussklemmen, p_index, p_AnzModuleProString, p_AnzStrings, p_Mppt)
+        End Sub
+
+        Public Sub StringAnschliessen(ByVal p_AnzahlAnschlussklemmen As Integer, ByVal p_index As Integer, ByVal p_AnzModuleProString As Integer, ByVal p_AnzStrings As Integer, ByVal p_Mppt As Integer)
+            setAnschlussklemme(p_AnzahlAnschlussklemmen, p_index, p_AnzModuleProString, p_AnzStrings, p_Mppt)
+        End Sub
+
+        Public Sub Zuruecksetzen(ByVal p_AnzahlAnschlussklemmen As Integer)
+            resetAnschlussklemmen(p_AnzahlAnschlussklemmen)
+        End Sub
+
+#End Region
+
     End Class
 
 End Namespace

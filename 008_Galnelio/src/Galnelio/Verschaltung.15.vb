@@ -106,7 +106,16 @@ Partial Public Class Verschaltung
     ''' <summary>
     ''' Anschlussklemmen des Wechselrichters
     ''' </summary><value>Liste von Anschlussklemmen</value><remarks></remarks>
-    Public ReadOnly Property Anschlussklemmen As [Interface].Strangverschaltung.Anschlussklemme.IDataList Implements [Interface].Strangverschaltung.IVerschaltung.Anschlussklemmen
+    Public Property Anschlussklemmen As Global.Datentypen.Anschlussklemmenliste
+        Get
+            Return Me.m_arrAnschlussklemmen
+        End Get
+        Set(ByVal value As Global.Datentypen.Anschlussklemmenliste)
+            Me.m_arrAnschlussklemmen = value
+        End Set
+    End Property
+
+    Private ReadOnly Property IVerschaltung_Anschlussklemmen As [Interface].Strangverschaltung.Anschlussklemme.IDataList Implements [Interface].Strangverschaltung.IVerschaltung.Anschlussklemmen
         Get
             Return Me.m_arrAnschlussklemmen
         End Get

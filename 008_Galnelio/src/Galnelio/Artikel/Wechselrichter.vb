@@ -327,6 +327,62 @@ Namespace Galnelio.Artikel
 #End Region
 
 #Region "Funktionen"
+        ' The terminal count, input voltage and current and the built-in disconnector under the
+        ' names the calculating wiring (Galnelio.Verschaltung) reads them by.
+        Public ReadOnly Property AnzahlAnschlussklemmen As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property Anschlussklemmen As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlEingaenge As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlStringEingaenge As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlStrings As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlStrang As Integer
+            Get
+                Return getAnzahlAnschlussklemmen()
+            End Get
+        End Property
+
+        Public ReadOnly Property MaxEingangsspannung As Decimal
+            Get
+                Return UdcMax_V
+            End Get
+        End Property
+
+        Public ReadOnly Property MaxEingangsstrom As Decimal
+            Get
+                Return getIdcMax_A()
+            End Get
+        End Property
+
+        Public ReadOnly Property HatFreischalter As Boolean
+            Get
+                Return DCFreischalter
+            End Get
+        End Property
+
         ''' <summary>
         ''' Summe der Anschlussklemmen aller MPP-Tracker.
         ''' </summary>
