@@ -289,6 +289,41 @@ Namespace Galnelio.Artikel
             Return (m_Isc_A + m_TK_Isc_AproK * (p_Temperatur_grad - c_STC_Temperatur_grad)) * p_Einstrahlung_W_pro_qm / c_STC_Einstrahlung_W_pro_qm
         End Function
 
+        ' The same values under the names the calculating wiring (Galnelio.Verschaltung) uses.
+        Public ReadOnly Property Leistung_Wp As Decimal
+            Get
+                Return Pmpp_W
+            End Get
+        End Property
+
+        Public ReadOnly Property Nennleistung As Decimal
+            Get
+                Return Pmpp_W
+            End Get
+        End Property
+
+        Public ReadOnly Property Isc As Decimal
+            Get
+                Return Isc_A
+            End Get
+        End Property
+
+        Public Function getUoc(ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, Optional ByVal p_Einstrahlungsabhaengig As Boolean = False) As Decimal
+            Return getUoc_V(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
+        End Function
+
+        Public Function getIsc(ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, Optional ByVal p_Einstrahlungsabhaengig As Boolean = False) As Decimal
+            Return getIsc_A(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
+        End Function
+
+        Public Function calcVmpp(ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, Optional ByVal p_Einstrahlungsabhaengig As Boolean = False) As Decimal
+            Return getUmpp_V(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
+        End Function
+
+        Public Function calcImpp(ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, Optional ByVal p_Einstrahlungsabhaengig As Boolean = False) As Decimal
+            Return getIMpp_A(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
+        End Function
+
         Private Shared Function getSpannungsfaktorEinstrahlung(ByVal p_Einstrahlung_W_pro_qm As Decimal, ByVal p_Einstrahlungsabhaengig As Boolean) As Decimal
             If Not p_Einstrahlungsabhaengig OrElse p_Einstrahlung_W_pro_qm <= 0 Then Return 1D
             Return CDec(1 + 0.05 * Math.Log(p_Einstrahlung_W_pro_qm / c_STC_Einstrahlung_W_pro_qm))
