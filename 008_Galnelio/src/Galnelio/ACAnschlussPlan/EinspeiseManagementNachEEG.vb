@@ -20,7 +20,7 @@ Namespace Galnelio.ACAnschlussplan
 
         Private Shared Function GetEinspeisemanagementdatei() As String
             ' The file lies in the database folder.
-            Return Galnelio.Helper.IO.CombinePath(ModPfadangaben.getPfadDatabase, Einspeisemanagementdatei)
+            Return Galnelio.Helper.IO.CombinePathAndFileName(ModPfadangaben.getPfadDatabase, Einspeisemanagementdatei)
         End Function
 
         Public Shared Function IstEinspeisemanagementdateiVorhanden() As Boolean
