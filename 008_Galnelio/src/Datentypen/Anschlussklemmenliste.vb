@@ -516,6 +516,16 @@ Namespace Datentypen
             resetAnschlussklemmen(p_AnzahlAnschlussklemmen)
         End Sub
 
+        Public Function gib_Klemme(ByVal p_index As Integer) As Anschlussklemme
+            Return getAnschlussklemme(p_index)
+        End Function
+
+        Public ReadOnly Property AnzahlModule() As Integer
+            Get
+                Return getAnzahlModule()
+            End Get
+        End Property
+
 #End Region
 
     End Class

@@ -233,6 +233,28 @@ Partial Public Class Verschaltung
         Return Me.Copy()
     End Function
 
+    Public Property Klemmenbelegung() As Anschlussklemmenliste
+        Get
+            Return m_arrAnschlussklemmen
+        End Get
+        Set(ByVal value As Anschlussklemmenliste)
+            m_arrAnschlussklemmen = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' PV power at STC in W, as calcGesamtPVLeistung_W works it out.
+    ''' </summary>
+    Public ReadOnly Property PvLeistungStc_W() As Decimal
+        Get
+            Return calcGesamtPVLeistung_W()
+        End Get
+    End Property
+
+    Public Function getPvStc_kW() As Decimal
+        Return calcGesamtPVLeistung_W() / 1000D
+    End Function
+
     Public Property ModulverteilerStufe1() As Galnelio.Stufe.Modulverteiler
         Get
             Return m_ModulverteilerStufe1

@@ -324,6 +324,18 @@ Namespace Galnelio.Artikel
             Return getIMpp_A(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
         End Function
 
+        Public ReadOnly Property DeklarierteLeistung_W As Decimal
+            Get
+                Return Pmpp_W
+            End Get
+        End Property
+
+        Public ReadOnly Property Flaeche_qm As Decimal
+            Get
+                Return Flaeche_m2
+            End Get
+        End Property
+
         Private Shared Function getSpannungsfaktorEinstrahlung(ByVal p_Einstrahlung_W_pro_qm As Decimal, ByVal p_Einstrahlungsabhaengig As Boolean) As Decimal
             If Not p_Einstrahlungsabhaengig OrElse p_Einstrahlung_W_pro_qm <= 0 Then Return 1D
             Return CDec(1 + 0.05 * Math.Log(p_Einstrahlung_W_pro_qm / c_STC_Einstrahlung_W_pro_qm))
