@@ -42,7 +42,7 @@ Namespace Galnelio
             ' Without a stage-2 distributor there are no terminals, so the count is 0.
             If Me.m_ModulverteilerStufe2 Is Nothing Then Return 0
             Dim anzahl As Integer = 0
-            Dim klemme As Datentypen.Anschlussklemme
+            Dim klemme As Global.Datentypen.Anschlussklemme
             For Each klemme In Me.m_ModulverteilerStufe2.Klemmen
                 If klemme Is Nothing Then
                     Continue For
@@ -63,7 +63,7 @@ Namespace Galnelio
                             Dim endeIndex As Integer = 0
                             Call Me.setStartUndEndeIndexDerKlemmen(p_MPPTrackerIndex, startIndex, endeIndex)
                             Dim anzahl As Integer = 0
-                            Dim klemme As Datentypen.Anschlussklemme
+                            Dim klemme As Global.Datentypen.Anschlussklemme
                             ' The range is inclusive at both ends.
                             For i As Integer = startIndex To endeIndex
                                 klemme = Me.m_ModulverteilerStufe2.Klemmen(i)
@@ -89,7 +89,7 @@ Namespace Galnelio
             Try
                 Dim anzahl As Integer = 0
                 Dim anzahlStaenke As Integer
-                Dim klemme As Datentypen.Anschlussklemme
+                Dim klemme As Global.Datentypen.Anschlussklemme
                 For Each klemme In Me.m_ModulverteilerStufe2.Klemmen
                     If klemme IsNot Nothing Then
                         ' Modules on a terminal are modules per string times strings. For example,
@@ -115,7 +115,7 @@ Namespace Galnelio
                             Call Me.setStartUndEndeIndexDerKlemmen(p_MPPTrackerIndex, startIndex, endeIndex)
 
                             Dim anzahl As Integer = 0
-                            Dim klemme As Datentypen.Anschlussklemme
+                            Dim klemme As Global.Datentypen.Anschlussklemme
                             For i As Integer = startIndex To endeIndex
                                 klemme = Me.m_ModulverteilerStufe2.Klemmen(i)
                                 If klemme Is Nothing Then
@@ -144,7 +144,7 @@ Namespace Galnelio
         Public Function berechneGesamtAnzahlStraengeproMV() As Integer
             Try
                 Dim gesamtAnzahlStraenge As Integer = 0
-                Dim klemme As Datentypen.Anschlussklemme
+                Dim klemme As Global.Datentypen.Anschlussklemme
                 For Each klemme In Me.m_ModulverteilerStufe2.Klemmen
                     If klemme Is Nothing Then
                         Continue For
@@ -192,7 +192,7 @@ Namespace Galnelio
         ''' </summary>
         Public Shadows Function ToString(ByVal p_arrEinstrahlung() As Integer, ByVal p_arrMittTemperatur() As Decimal) As String
             Dim komp As String = String.Empty
-            Dim klemme As Datentypen.Anschlussklemme
+            Dim klemme As Global.Datentypen.Anschlussklemme
             komp = komp & "" & Me.m_ModulverteilerStufe2.Anzahl_Klemmen.ToString("") & ""
             For Each klemme In Me.m_ModulverteilerStufe2.Klemmen
                 If klemme IsNot Nothing Then

@@ -35,7 +35,7 @@ Partial Public Class Verschaltung
             End If
 
             If Me.Anschlussklemmen Is Nothing Then
-                Me.Anschlussklemmen = New Datentypen.Anschlussklemmenliste()
+                Me.Anschlussklemmen = New Global.Datentypen.Anschlussklemmenliste()
             End If
 
             'Anzahl der Stränge je Anschluss
@@ -203,7 +203,7 @@ Partial Public Class Verschaltung
                     ' Each terminal adds its string count rounded down to an even number. So 3 and
                     ' 2 strings add 2 + 2 = 4, which makes 2 Y-connectors. Every term is even, so
                     ' the halving below is always exact.
-                    For Each anschlussklemme As Datentypen.Anschlussklemme In Me.Anschlussklemmen.ToArray()
+                    For Each anschlussklemme As Global.Datentypen.Anschlussklemme In Me.Anschlussklemmen.ToArray()
                         If anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzStrings Mod 2 = 0 Then
                             anzStraengeYST += anschlussklemme.AnzStrings
                         ElseIf anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzStrings > 0 Then
