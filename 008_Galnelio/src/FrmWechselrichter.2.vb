@@ -228,11 +228,6 @@ Partial Public Class FrmWechselrichter
 
     End Sub
 
-    Private Sub FrmWechselrichter_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-
-
-    End Sub
-
 
 #Region " Initialisierung der ListViews "
 

@@ -137,7 +137,7 @@ Partial Public Class FrmWechselrichter
 
     End Sub
 
-    Private Sub FrmWechselrichter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub FrmWechselrichter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ModPVscout.StoreDimensions()
     End Sub

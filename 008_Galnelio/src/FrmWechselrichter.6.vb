@@ -9,14 +9,6 @@ Partial Public Class FrmWechselrichter
     Inherits FrmDatabase
 
 #Region "Members"
-    Private m_toString As FrmMain.delegateLanguageString
-
-    Private m_WrListBenutzer As List(Of Wechselrichter)
-    Private m_WrListMelvaTo As List(Of Wechselrichter)
-
-    Private m_aktuelzuEditierendesWR As Wechselrichter
-
-    Private m_counter As Integer
 #End Region
 
 #Region "Eigene Methoden"

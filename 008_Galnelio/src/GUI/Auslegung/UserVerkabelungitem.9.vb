@@ -3,11 +3,6 @@ Namespace GUI.Auslegung
         Inherits UserAuslegungItem
 
         ''' <summary>
-        ''' Private, so only this class can attach a handler. With none attached, RaiseEvent does
-        ''' nothing and no cable list is requested.
-        ''' </summary>
-        Private Event holeGueltigeKabelAusDatenbank As holeGueltigeKabelAusDatenbankEventHandler
-        ''' <summary>
         ''' Passed unchanged with every lookup, so all runs of this item refer to the same wiring.
         ''' </summary>
         Private m_VerschaltungsIndex As Integer

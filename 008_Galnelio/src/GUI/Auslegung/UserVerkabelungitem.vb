@@ -41,7 +41,6 @@ Partial Public Class UserVerkabelungitem
 
 #Region "Fields"
 
-    Private m_VerschaltungsIndex As Integer
 
     Private m_gueltigeKabel As List(Of Strecke)
 
