@@ -255,6 +255,34 @@ Partial Public Class Verschaltung
         Return calcGesamtPVLeistung_W() / 1000D
     End Function
 
+    Public Property Leistungsfaktor_CosPhi_absolut() As Decimal
+        Get
+            Return m_LeistungsfaktorCosPhi_absolut
+        End Get
+        Set(ByVal value As Decimal)
+            m_LeistungsfaktorCosPhi_absolut = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Anschlussliste() As Anschlussklemmenliste
+        Get
+            Return m_arrAnschlussklemmen
+        End Get
+    End Property
+
+    ' ReadXml reads its values through these, each with the default for a missing or unreadable value.
+    Private Shared Function KonvertiereDecimal(ByVal p_Wert As String, ByVal p_Standard As Decimal) As Decimal
+        Return Galnelio.Helper.XML.XMLStringToDecimal(p_Wert, p_Standard)
+    End Function
+
+    Private Shared Function KonvertiereDouble(ByVal p_Wert As String, ByVal p_Standard As Double) As Double
+        Return Galnelio.Helper.XML.XMLStringToDouble(p_Wert, p_Standard)
+    End Function
+
+    Private Shared Function KonvertiereBoolean(ByVal p_Wert As String, ByVal p_Standard As Boolean) As Boolean
+        Return Galnelio.Helper.XML.XMLStringToBoolean(p_Wert, p_Standard)
+    End Function
+
     Public Property ModulverteilerStufe1() As Galnelio.Stufe.Modulverteiler
         Get
             Return m_ModulverteilerStufe1

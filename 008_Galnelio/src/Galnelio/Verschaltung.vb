@@ -79,13 +79,13 @@ Partial Public Class Verschaltung
                         Case ""
                             SolarLeistung = CDec(reader.ReadElementString())
                         Case "ModulverteilerStufe1"
-                            m_ModulverteilerStufe1 = New Modulverteiler
+                            m_ModulverteilerStufe1 = New Galnelio.Stufe.Modulverteiler
                             m_ModulverteilerStufe1.ReadXml(reader)
                         Case "ModulverteilerStufe2"
-                            m_ModulverteilerStufe2 = New Modulverteiler
+                            m_ModulverteilerStufe2 = New Galnelio.Stufe.Modulverteiler
                             m_ModulverteilerStufe2.ReadXml(reader)
                         Case "DCFreischalterStufe"
-                            m_DCFreischalterStufe = New Freischalter
+                            m_DCFreischalterStufe = New Galnelio.Stufe.Freischalter
                             m_DCFreischalterStufe.ReadXml(reader)
                         Case "PV_Modul"
                             m_PVModul = New PVModul
