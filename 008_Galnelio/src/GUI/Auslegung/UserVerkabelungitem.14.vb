@@ -22,25 +22,25 @@ Partial Public Class UserVerkabelungitem
     ''' <param name="p_startId">kabelstartende</param>
     ''' <param name="p_endId">kabelendende</param>
     Public Sub setzeGueltigeKabel(ByVal p_ueberschrift As String, _
-                                  ByVal p_kabelStrecke As List(Of Verkabelung.Strecke), _
-                                  ByVal p_momentaneKabelstreckenliste As Verkabelung.StreckeList, _
+                                  ByVal p_kabelStrecke As List(Of Galnelio.Auslegung.Verkabelung.Strecke), _
+                                  ByVal p_momentaneKabelstreckenliste As Galnelio.Auslegung.Verkabelung.StreckeList, _
                                   ByVal p_startId As Typ.PerepherieIndex, _
                                   ByVal p_endId As Typ.PerepherieIndex, _
                                   ByVal P_spannungsabfaelle As Dictionary(Of Integer, List(Of Double)), _
                                   ByVal p_energieverluste As Dictionary(Of Integer, List(Of Double)), _
-                                  ByVal p_ver As Verschaltung)
+                                  ByVal p_ver As Galnelio.Auslegung.Verschaltung)
         ' Without a cable list, no dialog opens and no event is raised.
         If (Not p_kabelStrecke Is Nothing) Then
             ' m_gueltigeKabel must already hold a list here. It is then replaced by a fresh copy,
             ' so the dialog works on its own list.
             m_gueltigeKabel.Clear()
             m_gueltigeKabel = Nothing
-            m_gueltigeKabel = New List(Of Verkabelung.Strecke)
+            m_gueltigeKabel = New List(Of Galnelio.Auslegung.Verkabelung.Strecke)
             m_gueltigeKabel.AddRange(p_kabelStrecke)
             Dim daste1 As New FrmVerkabelung(ParentForm, p_ueberschrift, m_gueltigeKabel, p_momentaneKabelstreckenliste, P_spannungsabfaelle, p_energieverluste, p_ver)
 
             daste1.ShowDialog()
-            Dim kabelstreckenList As New Verkabelung.StreckeList(p_startId.getWert(), p_endId.getWert())
+            Dim kabelstreckenList As New Galnelio.Auslegung.Verkabelung.StreckeList(p_startId.getWert(), p_endId.getWert())
             'wenn abbrechen berechnung wiederholen nicht nötig, 
             'da das von der letzten berechn. hier alte werte gesetzt werden
             If daste1.DialogResult = System.Windows.Forms.DialogResult.OK Then
@@ -52,14 +52,14 @@ Partial Public Class UserVerkabelungitem
                     ' Meterware rows are copied before the length is set, so the entered length
                     ' never changes the item shared with the combo box list. Without text, the
                     ' copy keeps its own length and DachID.
-                    If Typ.Base.Equals(CType(CType(cmbKabeltyp.Control, Galnelio.Controls.ComboBox).SelectedItem, Verkabelung.Strecke).StreckenTyp, Typ.Strecke.METERWARE) Then
+                    If Typ.Base.Equals(CType(CType(cmbKabeltyp.Control, Galnelio.Controls.ComboBox).SelectedItem, Galnelio.Auslegung.Verkabelung.Strecke).StreckenTyp, Typ.Strecke.METERWARE) Then
                         cmbKabeltyp = daste1.lvKabelstrecken.GetEmbeddedControl(RESOURCES.GUI_CONST.cmbKabeltyp & index.ToString)
-                        Dim kabel As Verkabelung.Strecke = CType(CType(cmbKabeltyp.Control, Galnelio.Controls.ComboBox).SelectedItem, Verkabelung.Strecke).copy()
+                        Dim kabel As Galnelio.Auslegung.Verkabelung.Strecke = CType(CType(cmbKabeltyp.Control, Galnelio.Controls.ComboBox).SelectedItem, Galnelio.Auslegung.Verkabelung.Strecke).copy()
                         Dim txtEingabe As Galnelio.Controls.ListView.EmbeddedControl = daste1.lvKabelstrecken.GetEmbeddedControl(RESOURCES.GUI_CONST.txtEinfacheLaengeID & index.ToString)
                         If Not String.IsNullOrEmpty(CType(txtEingabe.Control, Galnelio.Controls.TextBoxMaskedLanguage).Text) Then
                             txtEingabe = daste1.lvKabelstrecken.GetEmbeddedControl(RESOURCES.GUI_CONST.txtEinfacheLaengeID & index.ToString)
                             kabel.EinfacheLaenge_m = CDbl(CType(txtEingabe.Control, Galnelio.Controls.TextBoxMaskedLanguage).Text)
-                            kabel.DachID = CType(daste1.lvKabelstrecken.Items(index).Tag, Verkabelung.Strecke).DachID
+                            kabel.DachID = CType(daste1.lvKabelstrecken.Items(index).Tag, Galnelio.Auslegung.Verkabelung.Strecke).DachID
                         End If
                         kabelstreckenList.addStrecke(CType(kabel, Galnelio.Interface.Elektrik.IStrecke))
                     Else
