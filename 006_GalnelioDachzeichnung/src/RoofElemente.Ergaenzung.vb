@@ -148,10 +148,34 @@ Partial Public Class RoofElemente
     Public Sub BuildContextMenuHindernis(ByVal p1 As Object)
     End Sub
 
-    Public Sub BuildContextMenuMarkerL(ByVal p1 As Object)
+    ''' <summary>
+    ''' Modulraster-Menue: Startpunkt markieren, Raster aktivieren und deaktivieren. Die beiden
+    ''' Rastereintraege heissen so, wie ModulRaster sie ueber SetMenuItemVisible umschaltet
+    ''' (MENU_ITEM_3036 aktivieren, MENU_ITEM_3180 deaktivieren; anfangs ist kein Raster aktiv).
+    ''' </summary>
+    Public Sub BuildContextMenuMarkerL(ByVal p_ContextMenu As ContextMenu)
+        modulRasterItem = NeuerEintrag("modulRasterItem")
+        addModulRasterItem = NeuerEintrag("addModulRasterItem")
+        rasterAktivierenRoofElementItem = NeuerEintrag("MENU_ITEM_3036")
+        rasterDeaktivierenRoofElementItem = NeuerEintrag("MENU_ITEM_3180")
+        rasterDeaktivierenRoofElementItem.Visible = False
+        AddHandler addModulRasterItem.Click, AddressOf Me.addModulInRasterItem_Click
+        AddHandler rasterAktivierenRoofElementItem.Click, AddressOf Me.rasterAktivierenItem_Click
+        AddHandler rasterDeaktivierenRoofElementItem.Click, AddressOf Me.rasterDeaktivierenItem_Click
+        modulRasterItem.MenuItems.Add(addModulRasterItem)
+        modulRasterItem.MenuItems.Add(rasterAktivierenRoofElementItem)
+        modulRasterItem.MenuItems.Add(rasterDeaktivierenRoofElementItem)
+        p_ContextMenu.MenuItems.Add(modulRasterItem)
     End Sub
 
-    Public Sub BuildContextMenuNeigung(ByVal p1 As Object)
+    ''' <summary>Eintraege, die die Anzeige der Dachausrichtung (First und Sueden) ein- und ausschalten.</summary>
+    Public Sub BuildContextMenuNeigung(ByVal p_ContextMenu As ContextMenu)
+        ausrichtungAnzeigen = NeuerEintrag("ausrichtungAnzeigen")
+        ausrichtungAusblenden = NeuerEintrag("ausrichtungAusblenden")
+        AddHandler ausrichtungAnzeigen.Click, Sub(sender As Object, e As EventArgs) parentRoof.AusrichtungAnzeigen(True)
+        AddHandler ausrichtungAusblenden.Click, Sub(sender As Object, e As EventArgs) parentRoof.AusrichtungAnzeigen(False)
+        p_ContextMenu.MenuItems.Add(ausrichtungAnzeigen)
+        p_ContextMenu.MenuItems.Add(ausrichtungAusblenden)
     End Sub
 
 
@@ -159,7 +183,14 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub BuildContextMenuVereinfacht(ByVal p1 As Object)
+    ''' <summary>Vereinfachte Belegung: das Dach mit einem Klick hochkant oder quer voll belegen.</summary>
+    Public Sub BuildContextMenuVereinfacht(ByVal p_ContextMenu As ContextMenu)
+        Dim vollHochkant As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddModulVollItem")
+        Dim vollQuer As Galnelio.Zeichnung.Controls.Menue.MenuItem = NeuerEintrag("AddModulQuerformatVollItem")
+        AddHandler vollHochkant.Click, AddressOf Me.AddModulVollItem_Click
+        AddHandler vollQuer.Click, AddressOf Me.AddModulQuerformatVollItem_Click
+        p_ContextMenu.MenuItems.Add(vollHochkant)
+        p_ContextMenu.MenuItems.Add(vollQuer)
     End Sub
 
     Public Sub ButtonDACHLoeschen(ByVal p1 As Object)
@@ -837,10 +868,14 @@ Partial Public Class RoofElemente
         Return System.Math.Min(p_Laenge_cm * Me.ScaleFactor, p_Verfuegbar_px)
     End Function
 
+    ''' <summary>Nach einer Aenderung am Dach: Schatten von Objekten, die es nicht mehr gibt, entfallen.</summary>
     Public Sub SchattenBerechnen(ByVal p1 As Object)
+        Me.clearUeberfluessigenSchatten()
     End Sub
 
+    ''' <summary>Zeichnet die Schatten mit der Zeichenflaeche neu.</summary>
     Public Sub SchattenZeichnen(ByVal p1 As Object)
+        Me.Invalidate()
     End Sub
 
     Public Sub ScrollPositionSetzen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object)
@@ -996,10 +1031,21 @@ Partial Public Class RoofElemente
     Public Sub UpdateStrangVerschaltung()
     End Sub
 
-    Public Sub UpdateVerschattungPVModul(ByVal p1 As Object)
+    ''' <summary>Ein Modul der Reihe wurde geloescht: der Schatten, den die Reihe wirft, gilt nicht mehr.</summary>
+    Public Sub UpdateVerschattungPVModul(ByVal p_ShadyID As String)
+        Me.clearSchatten(p_ShadyID)
     End Sub
 
-    Public Sub UpdateVerschattung(Optional ByVal p1 As Object = Nothing)
+    ''' <summary>
+    ''' Die Modulreihe wurde verschoben: ihr Schatten gilt nicht mehr. Ohne Reihe (nach dem
+    ''' Platzieren) entfallen die Schatten von Objekten, die es nicht mehr gibt.
+    ''' </summary>
+    Public Sub UpdateVerschattung(Optional ByVal p_ShadyID As String = Nothing)
+        If p_ShadyID Is Nothing Then
+            Me.clearUeberfluessigenSchatten()
+        Else
+            Me.clearSchatten(p_ShadyID)
+        End If
     End Sub
 
 
@@ -1031,7 +1077,12 @@ Partial Public Class RoofElemente
         Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {minus, New PointF(minus.X, plus.Y), plus}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object)
+    ''' <summary>
+    ''' Dosen in einer Spalte mit Abstand, Modul am linken Rand der Einspeisung oder an einem
+    ''' Bogenkabel: Bogen links am Modul vorbei vom Minus- zum Pluspol.
+    ''' </summary>
+    Public Sub VerbindungMitAbstandErzeugenBogen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicherStrang As Boolean, ByVal p_Abstand As Decimal, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        Me.VerbindungZwischenMinusUndPlusPolAlsBogenLinksrumErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
     ''' <summary>Dosen in einer Spalte mit Abstand: senkrechte Linie vom Minus- zum Pluspol.</summary>
@@ -1039,7 +1090,16 @@ Partial Public Class RoofElemente
         Me.VerbindungZwischenMinusUndPlusPolAlsSenkrechteLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object)
+    ''' <summary>
+    ''' Letztes Modul einer Reihe zur Einspeisung: liegen die Anschluesse auf derselben Seite, gerade
+    ''' vom Minus- zum Pluspol, sonst ueber die Mitte zwischen beiden Polen.
+    ''' </summary>
+    Public Sub VerbindungMitEinspeisungErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_istGleicheSeite As Boolean, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels)
+        If p_istGleicheSeite Then
+            Me.VerbindungZwischenMinusUndPlusPolAlsGeradeLinieErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
+        Else
+            Me.VerbindungZurMitteErzeugen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, p_AnlegeArtDesKabels)
+        End If
     End Sub
 
 
@@ -1048,7 +1108,23 @@ Partial Public Class RoofElemente
         Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, New List(Of PointF) From {p_AnschlussDoseModul1.Loetpunkt_Minus1, p_AnschlussDoseModul2.Loetpunkt_Plus1}, p_AnlegeArtDesKabels)
     End Sub
 
-    Public Sub VerbindungUeberModulErzeugen(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object, ByVal p6 As Object, ByVal p7 As Object)
+    ''' <summary>
+    ''' Dosen, die weder in einer Reihe noch nah beieinander liegen: das Kabel laeuft ueber das
+    ''' Modul. Hochkant vom Minuspol senkrecht auf die halbe Hoehe zwischen beiden Polen, dort
+    ''' waagrecht und senkrecht zum Pluspol; quer entsprechend ueber die halbe Breite.
+    ''' </summary>
+    Public Sub VerbindungUeberModulErzeugen(ByVal p_AnschlussDoseModul1 As Controls.AnschlussDosePVModul, ByVal p_AnschlussDoseModul2 As Controls.AnschlussDosePVModul, ByVal p_Modul1 As Controls.PVModul, ByVal p_Modul2 As Controls.PVModul, ByVal p_istGleich As Boolean, ByVal p_AnlegeArtDesKabels As enumAnlegeArtDesKabels, ByVal p_Hochkant As Boolean)
+        Dim minus As PointF = p_AnschlussDoseModul1.Loetpunkt_Minus1
+        Dim plus As PointF = p_AnschlussDoseModul2.Loetpunkt_Plus1
+        Dim punkte As List(Of PointF)
+        If p_Hochkant Then
+            Dim mitteY As Single = (minus.Y + plus.Y) / 2.0F
+            punkte = New List(Of PointF) From {minus, New PointF(minus.X, mitteY), New PointF(plus.X, mitteY), plus}
+        Else
+            Dim mitteX As Single = (minus.X + plus.X) / 2.0F
+            punkte = New List(Of PointF) From {minus, New PointF(mitteX, minus.Y), New PointF(mitteX, plus.Y), plus}
+        End If
+        Me.KabelZwischenDosenAnlegen(p_AnschlussDoseModul1, p_AnschlussDoseModul2, punkte, p_AnlegeArtDesKabels)
     End Sub
 
 
@@ -1753,7 +1829,12 @@ Partial Public Class RoofElemente
 
     Public Property BackgroundImageVirtuellPVModul As Object
 
-    Public Property BackgroundPicture As PictureBox
+    ''' <summary>Die Hintergrundebene (PictureBoxHintergrund).</summary>
+    Public ReadOnly Property BackgroundPicture As PictureBox
+        Get
+            Return Me.PictureBoxHintergrund
+        End Get
+    End Property
 
     Public Property DistanceFromGround As Object
 
@@ -1785,7 +1866,12 @@ Partial Public Class RoofElemente
     End Function
 
 
-    Public Property HooksPicture As PictureBox
+    ''' <summary>Die mittlere Ebene zwischen Hintergrund und Dach (PictureBoxSchatten).</summary>
+    Public ReadOnly Property HooksPicture As PictureBox
+        Get
+            Return Me.PictureBoxSchatten
+        End Get
+    End Property
 
     Public Property IsDrawing As Boolean
 
@@ -1797,7 +1883,12 @@ Partial Public Class RoofElemente
 
     Public Property ModuleSlope_math As Object
 
-    Public Property ModulsPicture As PictureBox
+    ''' <summary>Die Ebene des Daches mit den Modulen (PictureBoxDach).</summary>
+    Public ReadOnly Property ModulsPicture As PictureBox
+        Get
+            Return Me.PictureBoxDach
+        End Get
+    End Property
 
     Public Property Modul As Object
 
@@ -1812,9 +1903,12 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Property RoofSize As Single
-
-    Public Property RoofdisplayModus As Boolean
+    ''' <summary>Groesse eines Dachpunktes (cm); die Zeichnung beginnt um ihre Haelfte versetzt.</summary>
+    Public ReadOnly Property RoofSize As Single
+        Get
+            Return Me.RoofpointSize_cm
+        End Get
+    End Property
 
     Public Property RotationAngleModul As Object
 
@@ -2897,6 +2991,8 @@ Partial Public Class RoofElemente
                 punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm))
                 Me.AddRoofPoint(punkt)
             Next
+            ' Die Dachabmessung (m_RoofLeft_mm ...) folgt den neuen Punkten.
+            Me.UpdateRoofAbmessung()
         End If
         For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
             punkt.Visible = p_Sichtbar
