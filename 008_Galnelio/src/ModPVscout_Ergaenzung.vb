@@ -1,0 +1,177 @@
+' Module members that only the modrest parts of ModPVscout ask for: the licence and feature checks and
+' the standard colours of the navigation steps (ModPVscout.64-66), the local location count's folder listing,
+' the live maker IDs of the article catalogues (ModDatenbank*), the main window and project accessors, small
+' text, list and database helpers.
+Partial Public Module ModPVscout
+
+    ''' <summary>
+    ''' The restricted version (the mounting-system version) leaves out design, wiring, storage,
+    ''' pricing and economics.
+    ''' </summary>
+    Private Function istEingeschraenkteVersion() As Boolean
+        Return ModMelvaToLizenz.isGestellversionVersion()
+    End Function
+
+    ''' <summary>
+    ''' The parts-list-only version is the mounting-system version.
+    ''' </summary>
+    Private Function istNurStuecklistenVersion() As Boolean
+        Return ModMelvaToLizenz.isGestellversionVersion()
+    End Function
+
+    ''' <summary>
+    ''' Without the mounting-system calculation there is no parts list.
+    ''' </summary>
+    Private Function istOhneStueckliste() As Boolean
+        Return Not ModStyleVerwaltung.GestellsystemberechnungAktiv()
+    End Function
+
+    Private Function istVerbrauchFreigeschaltet() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
+    Private Function istVerbrauchAktiviert() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
+    Private Function istSpeicherAktiviert() As Boolean
+        Return ModStyleVerwaltung.AkkuAktiv()
+    End Function
+
+    Private Function istPreiskalkulationAktiviert() As Boolean
+        Return ModStyleVerwaltung.PreiskalkulationAktiv()
+    End Function
+
+    ''' <summary>
+    ''' Tools and the quick design are shown to the customer only where the quick design is active.
+    ''' </summary>
+    Private Function checkKundenanzeige() As Boolean
+        Return ModStyleVerwaltung.SchnellauslegungAktiv()
+    End Function
+
+    Private Function getBannerLink() As String
+        Return ""
+    End Function
+
+    Private Function getStatusLeisteText() As String
+        Return ModMelvaToLizenz.getVersionstyp()
+    End Function
+
+    Private Function getStatusLeisteFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().backColor
+    End Function
+
+    Private Function getMenueHintergrundFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().backColor
+    End Function
+
+    Private Function getMenueTextFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().defaultForeColor
+    End Function
+
+    Private Function getMenueAuswahlFarbe() As Color
+        Return FirmenEinstellungen.FarbEinstellung.getStandardEinstellungen().highlightBackColor
+    End Function
+
+    ''' <summary>
+    ''' The names of the entries (files and folders) of a folder; Nothing when the folder is missing.
+    ''' </summary>
+    Private Function getVerzeichnisStruktur(ByVal p_Pfad As String) As String()
+        If Not System.IO.Directory.Exists(p_Pfad) Then Return Nothing
+        Return System.IO.Directory.GetFileSystemEntries(p_Pfad).Select(Function(e) System.IO.Path.GetFileName(e)).ToArray()
+    End Function
+
+    Private Function istLeererEintrag(ByVal p_Eintrag As String) As Boolean
+        Return String.IsNullOrWhiteSpace(p_Eintrag)
+    End Function
+
+    ''' <summary>
+    ''' Gives each article of a catalogue the maker ID that the live maker list
+    ''' (getLive_HerstellerIdDatabase) holds for its maker's name. Without that list, or for a maker
+    ''' it does not name, the article keeps its own.
+    ''' </summary>
+    Public Sub SetzeLive_HerstellerID(Of TypeWithHersteller As Galnelio.Artikel.Artikel)(ByRef p_DbArtikel As List(Of TypeWithHersteller))
+        Dim liveHersteller As List(Of Galnelio.Live_HerstellerID) = getLive_HerstellerIdDatabase()
+        If liveHersteller Is Nothing OrElse p_DbArtikel Is Nothing Then Return
+
+        For Each einArtikel As Galnelio.Artikel.Artikel In p_DbArtikel
+            Dim hersteller As String = einArtikel.Hersteller
+            Dim eintrag As Galnelio.Live_HerstellerID = liveHersteller.Find(Function(l) l IsNot Nothing AndAlso String.Equals(l.HerstellerName, hersteller, StringComparison.OrdinalIgnoreCase))
+            If eintrag IsNot Nothing Then
+                einArtikel.HerstellerID = eintrag.HerstellerID
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The main window (g_dlgMain) and the open project (g_projekt) under the names the module's
+    ''' parts read them by.
+    ''' </summary>
+    Friend Function getFrmMain() As FrmMain
+        Return g_dlgMain
+    End Function
+
+    Private Function getDlgMainWithinModule() As FrmMain
+        Return g_dlgMain
+    End Function
+
+    Private Function getProjekt() As Projekt
+        Return g_projekt
+    End Function
+
+    ''' <summary>
+    ''' The hidden texts of the module database export (modPVscout.59). It decodes nothing: the number
+    ''' is returned as text.
+    ''' </summary>
+    Private Function dictSprache(ByVal p_Nummer As Integer) As String
+        Return CStr(p_Nummer)
+    End Function
+
+    ''' <summary>
+    ''' Stands for the decoding of the code's hidden strings (ModDatenbankGarleRen). It decodes nothing:
+    ''' the argument is returned as it is.
+    ''' </summary>
+    Friend Function decryptMySystem(ByVal p_Text As String) As String
+        Return p_Text
+    End Function
+
+    ''' <summary>
+    ''' True for Nothing, an empty text and an empty list.
+    ''' </summary>
+    Friend Function LeerOderNothing(ByVal p_Wert As Object) As Boolean
+        If p_Wert Is Nothing Then Return True
+        If TypeOf p_Wert Is String Then Return CStr(p_Wert).Length = 0
+        If TypeOf p_Wert Is ICollection Then Return CType(p_Wert, ICollection).Count = 0
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Appends a field to a line: the separator goes between fields, not before the first.
+    ''' </summary>
+    Friend Function sepFuegeAnStringAn(ByVal p_Text As String, ByVal p_Anhang As String, ByVal p_Separator As String) As String
+        If String.IsNullOrEmpty(p_Text) Then Return p_Anhang
+        Return p_Text & p_Separator & p_Anhang
+    End Function
+
+    ''' <summary>
+    ''' Whether an article of the databases is available.
+    ''' </summary>
+    Friend Function istVerfuegbar(ByVal p_Artikel As Galnelio.Artikel.Artikel) As Boolean
+        Return p_Artikel IsNot Nothing AndAlso p_Artikel.ArtikelIstVerfuegbar
+    End Function
+
+    ''' <summary>
+    ''' The folder of the product databases, ending in a separator.
+    ''' </summary>
+    Friend Function getDatenbankPfad() As String
+        Return getPfadDatabaseInklDirectorySeparatorChar()
+    End Function
+
+    ''' <summary>
+    ''' Writes a database list to its file in the folder given, in the flavour given.
+    ''' </summary>
+    Friend Function Serialisieren(Of T)(ByVal p_Pfad As String, ByVal p_Objekt As T, ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType, ByVal p_boOverwrite As Boolean) As Boolean
+        Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(p_Pfad, p_Objekt, p_Typ, p_boOverwrite)
+    End Function
+
+End Module
