@@ -17,7 +17,9 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Zeigt den Stand nach dem Wechsel der Ansicht.</summary>
     Public Sub AktualisiereStatus()
+        parentRoof.UpdateStatus()
     End Sub
 
     Public Property AktuelleModulbezeichnung As Object
@@ -77,8 +79,9 @@ Partial Public Class RoofElemente
 
     Public Property AuswahlRechteck As RectangleF
 
-    Public Function AutoScrollAktiv() As Object
-        Return Nothing
+    ''' <summary>Die Zeichnung rollt in jeder Ansicht mit, wie init_pictureBoxen es einrichtet.</summary>
+    Public Function AutoScrollAktiv() As Boolean
+        Return True
     End Function
 
     Private m_BauelementEbene As Bildebene
@@ -706,7 +709,15 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Die Bildebene des Daches: das Feld pictureBoxRoof, unter dem die Zeichnung sie anspricht.</summary>
     Public Property PictureBoxDach As PictureBox
+        Get
+            Return Me.pictureBoxRoof
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.pictureBoxRoof = value
+        End Set
+    End Property
 
     Public Property PictureBoxHintergrund As PictureBox
 
@@ -932,7 +943,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub SetzeKabelmodus(ByVal p1 As Object)
+    ''' <summary>Schaltet das Zeichnen von Kabeln (kabelModus des Daches) ein oder aus.</summary>
+    Public Sub SetzeKabelmodus(ByVal p_An As Boolean)
+        parentRoof.kabelModus = p_An
     End Sub
 
     Public Sub ShowModulFields()
@@ -1008,7 +1021,9 @@ Partial Public Class RoofElemente
     Public Sub ToogleRoofDesing(ByVal p1 As Object)
     End Sub
 
-    Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Schaltet das Mitrollen des Steuerelements ein oder aus.</summary>
+    Public Sub TurnOnOffAutoScroll(ByVal p_Steuerelement As ScrollableControl, ByVal p_An As Boolean)
+        If p_Steuerelement IsNot Nothing Then p_Steuerelement.AutoScroll = p_An
     End Sub
 
 
@@ -1228,7 +1243,9 @@ Partial Public Class RoofElemente
     Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub aktualisiereDachModus(ByVal p1 As Object)
+    ''' <summary>Der Dachmodus wurde gesetzt: die Ansicht folgt ihm.</summary>
+    Public Sub aktualisiereDachModus(ByVal p_Dachmodus As enumDachModus)
+        Me.RoofAnsichtGeandert(p_Dachmodus)
     End Sub
 
 
@@ -1480,8 +1497,9 @@ Partial Public Class RoofElemente
     Public Property getYMin As Object
 
 
-    Public Function gibScrollContainer() As Object
-        Return Nothing
+    ''' <summary>Der Rahmen des Daches, in dem die Zeichnung rollt.</summary>
+    Public Function gibScrollContainer() As ScrollableControl
+        Return parentRoof.RoofFrame
     End Function
 
     Public Property hasChanged As Boolean
@@ -1591,7 +1609,9 @@ Partial Public Class RoofElemente
         Return Me.parentRoof.ModusKabelZeichnen = enumModusKabelZeichnen.Wegpunkte
     End Function
 
+    ''' <summary>Passt das Kontextmenue an die neue Ansicht an.</summary>
     Public Sub kontextAnpassen()
+        Me.AnsichtGeandertUndSetztKontextMenue()
     End Sub
 
     Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
@@ -2801,9 +2821,10 @@ Partial Public Class RoofElemente
         Me.setLanguage()
     End Sub
 
-    ''' <summary>Fuegt die Eintraege fuer Module, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
+    ''' <summary>Fuegt die Eintraege fuer Module, Bearbeiten, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
     Public Sub MenueEintraegeHinzufuegen()
         Me.BuildContextMenuModule(m_ContextMenu)
+        Me.BuildContextMenuBearbeiten(m_ContextMenu)
         Me.BuildContextMenuAuswahl(m_ContextMenu)
         Me.BuildContextMenuDachkonstruktion(m_ContextMenu)
         Me.BuildContextMenuZoom(m_ContextMenu)

@@ -100,6 +100,24 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' The drawing switches its views: module view, string wiring and the cabling layer. The
+    ' cabling layer of a roof without cables starts in cable drawing mode.
+    <Fact>
+    Public Sub Ansichten_Wechseln()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            For Each modus As enumDachModus In New enumDachModus() {enumDachModus.ModulEbene, enumDachModus.Strangverschaltung, enumDachModus.StrangverschaltungVekabelungsEbene}
+                dach.RoofElemente1.DachModus = modus
+                Assert.Equal(modus, dach.RoofElemente1.DachModus)
+            Next
+            Assert.True(dach.kabelModus)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
