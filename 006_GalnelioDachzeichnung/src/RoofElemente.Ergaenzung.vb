@@ -222,7 +222,12 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property DachDaten As Object
+    ''' <summary>Die Daten der Dachzeichnung (DatenZeichnung des Daches).</summary>
+    Public ReadOnly Property DachDaten As Data.Dachzeichnung
+        Get
+            Return parentRoof.DatenZeichnung
+        End Get
+    End Property
 
     Private m_DachEbene As Bildebene
 
@@ -677,7 +682,9 @@ Partial Public Class RoofElemente
         End Get
     End Property
 
+    ''' <summary>Zeichnet die Module an ihrer neuen Lage.</summary>
     Public Sub NachVerschieben()
+        Me.Invalidate()
     End Sub
 
 
@@ -1467,25 +1474,48 @@ Partial Public Class RoofElemente
     End Function
 
 
+    ''' <summary>Die Flaeche (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelectedModuleValidRegion() As Region
-        Return Nothing
+        Return New Region(Me.getSelektiertePVModulePfad())
     End Function
 
-
-    Public Function getSelektiertePVModuleGraphicsPath(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Drawing2D.GraphicsPath
-        Return Nothing
+    ''' <summary>
+    ''' Umriss (cm, wie die Dachpunkte) der ausgewaehlten Module, um den Versatz verschoben: ein
+    ''' Modul bei 500 mm, 1000 mm breit, um 100 cm verschoben, reicht von 150 bis 250 cm.
+    ''' </summary>
+    Public Function getSelektiertePVModuleGraphicsPath(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single, ByVal p3 As Object) As Drawing2D.GraphicsPath
+        Dim pfad As New Drawing2D.GraphicsPath(Drawing2D.FillMode.Winding)
+        For Each modul As Controls.PVModul In Me.getSelectedPVModule()
+            pfad.AddRectangle(New RectangleF(modul.PositionInMM.X / 10.0F + p_OffsetX_cm, modul.PositionInMM.Y / 10.0F + p_OffsetY_cm, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+        Next
+        Return pfad
     End Function
 
+    ''' <summary>Umriss (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
-        Return Nothing
+        Return Me.getSelektiertePVModuleGraphicsPath(0, 0, Nothing)
     End Function
 
     Public Function getSelektiertesObjektRect() As RectangleF
         Return Nothing
     End Function
 
-    Public Function getValidRegionOhneSelektierteModule(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>
+    ''' Die Flaeche (cm), in die die ausgewaehlten Module geschoben werden duerfen: die gueltige
+    ''' Dachflaeche (mm, in cm umgerechnet) ohne die Flaechen der nicht ausgewaehlten Module.
+    ''' </summary>
+    Public Function getValidRegionOhneSelektierteModule(ByVal p_RegionValid_mm As Region) As Region
+        Dim frei As New Region(p_RegionValid_mm.GetRegionData())
+        Using umrechnung As New Drawing2D.Matrix()
+            umrechnung.Scale(0.1F, 0.1F)
+            frei.Transform(umrechnung)
+        End Using
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If Not modul.Selected Then
+                frei.Exclude(New RectangleF(modul.PositionInMM.X / 10.0F, modul.PositionInMM.Y / 10.0F, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+            End If
+        Next
+        Return frei
     End Function
 
     Public Property getXMax As Object
@@ -1573,8 +1603,9 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function istModuleAnPosition(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
+    ''' <summary>True, wenn die verschobenen Module nicht ganz in der freien Flaeche liegen (dort liegt schon etwas).</summary>
+    Public Function istModuleAnPosition(ByVal p_RegionVerschoben As Region, ByVal p_RegionFrei As Region) As Boolean
+        Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
     End Function
 
     Public Function istRestloch(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean

@@ -118,6 +118,40 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A module field of 2 x 3 modules 1000 x 1700 mm at 500 mm from the left edge is moved as a
+    ' whole: 100 cm to the right puts the first module at 500 + 1000 = 1500 mm; another 800 cm
+    ' would take the field (3 x 1000 + 2 x 20 = 3040 mm wide, from 1500 mm) past the 10 m eaves,
+    ' so that move is refused and the field stays.
+    <Fact>
+    Public Sub Module_Verschieben()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim feld As New Controls.ModulField()
+            feld.Left_mm = 500
+            feld.Top_mm = 500
+            feld.ModulAbmessungen_mm = New Size(1000, 1700)
+            feld.ModulGroesse = New Size(20, 20)
+            feld.IstModulFeld = True
+            feld.Zeilenanzahl = 2
+            feld.Spaltenanzahl = 3
+            dach.RoofElemente1.AddModulFeld(feld)
+            Dim erstes As Controls.PVModul = dach.RoofElemente1.ListePVModule(0)
+            Dim x_mm As Integer = erstes.PositionInMM.X
+            For Each modul As Controls.PVModul In dach.RoofElemente1.ListePVModule
+                modul.Selected = True
+            Next
+
+            Assert.True(dach.RoofElemente1.SelectedModulShiftStart(100, 0))
+            Assert.Equal(x_mm + 1000, erstes.PositionInMM.X)
+            Assert.False(dach.RoofElemente1.SelectedModulShiftStart(800, 0))
+            Assert.Equal(x_mm + 1000, erstes.PositionInMM.X)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {

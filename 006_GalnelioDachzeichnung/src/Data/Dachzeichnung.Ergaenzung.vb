@@ -69,6 +69,9 @@ Partial Class Dachzeichnung
 
     Public Property AusrichtungIgnorieren As Boolean
 
+    ''' <summary>Rollposition der Ansicht je Rahmen (Name), gemerkt vor dem Verschieben von Modulen.</summary>
+    Public ReadOnly Property ScrollPositionen As New Dictionary(Of String, Point)
+
     Public Property Dachgroesse As Object
 
     Public Property Gebaeudehoehe As Integer
