@@ -2051,7 +2051,7 @@ Partial Public Class RoofElemente
     ''' <summary>
     ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
     ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module, Schienen,
-    ''' Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
+    ''' Dachobjekte, Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
     ''' toDatenDachzeichnung sie schreibt.
     ''' </summary>
     Public Sub RoofEinlesen(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
@@ -2080,6 +2080,7 @@ Partial Public Class RoofElemente
         Me.LesePVModuleEin(p_DatenDachzeichnung)
         Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
         Me.LeseSchienenEin(p_DatenDachzeichnung)
+        Me.LeseDachobjekteEin(p_DatenDachzeichnung, False, False, False)
         Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
         Me.LeseBuegelEin(p_DatenDachzeichnung)
         Me.LeseVerblechungEin(p_DatenDachzeichnung)

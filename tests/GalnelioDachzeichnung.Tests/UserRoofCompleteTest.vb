@@ -152,6 +152,25 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A chimney 1 m x 1 m at x 4 m, y 1 m of the drawing's data is read into the control and
+    ' saved back with the same corners (4, 1), (4, 2), (5, 2), (5, 1) m.
+    <Fact>
+    Public Sub Kamin_LesenUndSpeichern()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            daten.ListeDachobjekte.Add(CType(daten.createDachobjekt(1, enumDisturbObjektType.KaminEckig, "Kamin", 400, 100, 1, 1, 0, 1.5D, 0), Data.Dachobjekt))
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Assert.Equal(1, dach.RoofElemente1.ListeStoerObjekte.Count)
+
+            Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            Assert.Equal(1, gespeichert.ListeDachobjekte.Count)
+            Assert.Equal(daten.ListeDachobjekte(0).ListeEckpunkteVonLinksUnten_m, gespeichert.ListeDachobjekte(0).ListeEckpunkteVonLinksUnten_m)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
