@@ -296,6 +296,12 @@ Partial Public Class Kombination
         DrawLine(steigung, width, False)
     End Sub
 
+    ' Bewegt die Bleistiftposition um width in Richtung steigung (Grad), ohne zu zeichnen
+    Private Sub bewegeCursor(ByVal steigung As Integer, ByVal width As Single)
+        m_CursorX = m_CursorX + CSng(System.Math.Cos(((steigung * System.Math.PI) / 180)) * width)
+        m_CursorY = m_CursorY - CSng(System.Math.Sin(((steigung * System.Math.PI) / 180)) * width)
+    End Sub
+
     ' Zeichnet ein Rechteck und beschriftet es auch gleich
     Private Sub DrawRectangle(ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal height As Single, Optional ByVal Right2Left As Boolean = False, Optional ByVal str As String = "", Optional ByVal positionierung As Boolean = False)
 

@@ -39,23 +39,23 @@ Partial Public Class Kombination
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("$$7 Rasterblech", x_mv2, y_mv2, m_fontSuperKlein)
-            druckLinieVomCursor(180, 3, True)
+            DrawLine(180, 3, True)
             bewegeCursor(90, 2)
             bewegeCursor(270, 2)
-            druckLinie(m_CursorX - 15, m_CursorY, 0, 8, True)
+            DrawLine(m_CursorX - 15, m_CursorY, 0, 8, True)
             bewegeCursor(30, 7)
-            druckLinieVomCursor(180, 8, True)
+            DrawLine(180, 8, True)
         ElseIf p_AnzahlModulverteiler1Stufe = 0 Or p_AnzahlModulverteiler2Stufe = 0 Then
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("$$7 Rasterblech", x_mv2, y_mv2, m_fontSuperKlein)
-            druckLinieVomCursor(180, 13, True)
+            DrawLine(180, 13, True)
             y_mv2 = m_CursorY + 2
             druckText("Erdung", x_mv2, y_mv2, m_fontSuperKlein)
         End If
 
         If p_MaxAnzahlModuleProString < 5 Then
-            druckLinieVomCursor(180, 13, True)
+            DrawLine(180, 13, True)
         End If
 
         'Schleife, die die Module durchläuft und zeichnet
@@ -66,14 +66,14 @@ Partial Public Class Kombination
             ' mark, positions 4 to Max-2 are skipped, and the last two are drawn. With 8 modules:
             ' 1, 2, break, 7, 8. With 4 or fewer, every module is drawn.
             If anzModule = 3 And p_MaxAnzahlModuleProString > 4 Then
-                druckLinieVomCursor(180, 3, True)
+                DrawLine(180, 3, True)
                 e_mv = 6
                 breite = 2
                 y_mv2 = m_CursorY - e_mv / 2
                 m_g.FillRectangle(m_whiteBrush, m_CursorX, y_mv2, breite, e_mv)
-                druckLinie(m_CursorX, y_mv2, 270, e_mv, False)
-                druckLinie(m_CursorX + breite, y_mv2, 270, e_mv, False)
-                druckLinieVomCursor(180, 2, True)
+                DrawLine(m_CursorX, y_mv2, 270, e_mv, False)
+                DrawLine(m_CursorX + breite, y_mv2, 270, e_mv, False)
+                DrawLine(180, 2, True)
             ElseIf Not (anzModule > 3 And anzModule + 1 < p_MaxAnzahlModuleProString) Then
                 relevanteStrangPos = druckModul(strNo, anzModule, trafolos)
             End If
@@ -82,30 +82,30 @@ Partial Public Class Kombination
             ' earthing point. Position 1 is always drawn, so relevanteStrangPos is set here.
             If anzModule = 1 And trafolos Then
                 x_mv2 = aufPixelRunden(1.5 * m_einheitX)
-                druckLinie(x_mv2, relevanteStrangPos.Y, 0, relevanteStrangPos.X - x_mv2, False, m_blackPenDottedErdung)
+                DrawLine(x_mv2, relevanteStrangPos.Y, 0, relevanteStrangPos.X - x_mv2, False, m_blackPenDottedErdung)
             End If
 
             AnzModuleNochZuZeichnen = AnzModuleNochZuZeichnen - 1
         Next  'next modul
 
         If p_AnzahlModulverteiler1Stufe = 0 And p_AnzahlModulverteiler2Stufe = 0 Then
-            druckLinieVomCursor(270, 5, True)
+            DrawLine(270, 5, True)
             ' Stops 10 short of the last object, leaving space for the earthing end drawn after
             ' it.
             xWeg = letztesObjektPos.X - m_CursorX - 10
-            druckLinieVomCursor(0, xWeg, True)
+            DrawLine(0, xWeg, True)
             bewegeCursor(30, 7)
             m_CursorX += 7
             bewegeCursor(90, 2)
             bewegeCursor(270, 2)
-            druckLinieVomCursor(0, 3, True)
+            DrawLine(0, 3, True)
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("Erdung", x_mv2, y_mv2, m_fontSuperKlein)
         Else
-            druckLinieVomCursor(270, 5, True)
+            DrawLine(270, 5, True)
             xWeg = letztesObjektPos.X - m_CursorX
-            druckLinieVomCursor(0, xWeg, True)
+            DrawLine(0, xWeg, True)
         End If
 
         Return relevanteStrangPos
@@ -133,23 +133,23 @@ Partial Public Class Kombination
         xPosLinie = m_CursorX
         YPosLinie = m_CursorY
 
-        druckLinie(x, y, steigung, width, True)
+        DrawLine(x, y, steigung, width, True)
         spitze = New PointF(m_CursorX, m_CursorY)
 
         ' Steps back from the tip by the tip length to the base centre. Each side then takes half
         ' of spitzenbreite, so the base is spitzenbreite wide: 5 gives corners 2.5 either side.
-        druckLinie(m_CursorX, m_CursorY, steigung + 180, spitzenlaenge, True)
+        DrawLine(m_CursorX, m_CursorY, steigung + 180, spitzenlaenge, True)
 
         xPosBasis = m_CursorX
         yPosBasis = m_CursorY
 
-        druckLinie(m_CursorX, m_CursorY, steigung - 90, spitzenbreite / 2, True) 'linke seite des Pfeils zeichnen
+        DrawLine(m_CursorX, m_CursorY, steigung - 90, spitzenbreite / 2, True) 'linke seite des Pfeils zeichnen
         eckeLinks = New PointF(m_CursorX, m_CursorY)
 
         m_CursorX = xPosBasis
         m_CursorY = yPosBasis
 
-        druckLinie(m_CursorX, m_CursorY, steigung + 90, spitzenbreite / 2, True) 'rechte seite des Pfeils zeichnen
+        DrawLine(m_CursorX, m_CursorY, steigung + 90, spitzenbreite / 2, True) 'rechte seite des Pfeils zeichnen
         eckeRechts = New PointF(m_CursorX, m_CursorY)
 
         'Dreieck in Koordinaten
@@ -179,7 +179,7 @@ Partial Public Class Kombination
         e_mv = 5
         modulBreite = 12
 
-        druckLinieVomCursor(180, 3, True)
+        DrawLine(180, 3, True)
 
         x_mv2 = aufPixelRunden(m_CursorX + 0.5)
         y_mv2 = m_CursorY - 3
@@ -198,7 +198,7 @@ Partial Public Class Kombination
 
         If trafolos Then
             x_mv2 -= modulBreite / 2
-            druckLinie(x_mv2, m_CursorY, 90, 2, False, m_blackPenDottedErdung)
+            DrawLine(x_mv2, m_CursorY, 90, 2, False, m_blackPenDottedErdung)
             ' End of the 2-long dotted stub; the caller draws the horizontal earthing line to this
             ' point.
             relevantePos = New PointF(x_mv2, m_CursorY - 2)
@@ -212,7 +212,7 @@ Partial Public Class Kombination
         y_mv2 = aufPixelRunden(m_CursorY - 3.25)
         druckText("Erdung", x_mv2, y_mv2, m_fontSuperKlein)
 
-        druckLinieVomCursor(180, 3, True)
+        DrawLine(180, 3, True)
 
         Return relevantePos
     End Function
@@ -245,22 +245,22 @@ Partial Public Class Kombination
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("$$7 Rasterblech", x_mv2, y_mv2, m_fontSuperKlein)
-            druckLinieVomCursor(180, 3, True)
+            DrawLine(180, 3, True)
             bewegeCursor(90, 2)
             bewegeCursor(270, 2)
-            druckLinie(m_CursorX - 15, m_CursorY, 0, 8, True)
+            DrawLine(m_CursorX - 15, m_CursorY, 0, 8, True)
             bewegeCursor(30, 7)
         ElseIf p_AnzahlModulverteiler1Stufe = 0 Or p_AnzahlModulverteiler2Stufe = 0 Then
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("$$7 Rasterblech", x_mv2, y_mv2, m_fontSuperKlein)
-            druckLinieVomCursor(180, 13, True)
+            DrawLine(180, 13, True)
             y_mv2 = m_CursorY + 2
             druckText("Erdung", x_mv2, y_mv2, m_fontSuperKlein)
         End If
 
         If p_arrAnzModuleProString(strNo - 1) < 5 Then
-            druckLinieVomCursor(180, 13, True)
+            DrawLine(180, 13, True)
         End If
 
         'Schleife, die die Module durchläuft und zeichnet
@@ -268,42 +268,42 @@ Partial Public Class Kombination
             If AnzModuleNochZuZeichnen = 0 Then Exit For
 
             If anzModule = 3 And p_arrAnzModuleProString(strNo - 1) > 4 Then
-                druckLinieVomCursor(180, 3, True)
+                DrawLine(180, 3, True)
                 e_mv = 6
                 breite = 2
                 y_mv2 = m_CursorY - e_mv / 2
                 m_g.FillRectangle(m_whiteBrush, m_CursorX, y_mv2, breite, e_mv)
-                druckLinie(m_CursorX, y_mv2, 270, e_mv, False)
-                druckLinie(m_CursorX + breite, y_mv2, 270, e_mv, False)
-                druckLinieVomCursor(180, 2, True)
+                DrawLine(m_CursorX, y_mv2, 270, e_mv, False)
+                DrawLine(m_CursorX + breite, y_mv2, 270, e_mv, False)
+                DrawLine(180, 2, True)
             ElseIf Not (anzModule > 3 And anzModule + 1 < p_arrAnzModuleProString(strNo - 1)) Then
                 relevanteStrangPos = druckModul(strNo, anzModule, trafolos)
             End If
 
             If anzModule = 1 And trafolos Then
                 x_mv2 = aufPixelRunden(1.5 * m_einheitX)
-                druckLinie(x_mv2, relevanteStrangPos.Y, 0, relevanteStrangPos.X - x_mv2, False, m_blackPenDottedErdung)
+                DrawLine(x_mv2, relevanteStrangPos.Y, 0, relevanteStrangPos.X - x_mv2, False, m_blackPenDottedErdung)
             End If
 
             AnzModuleNochZuZeichnen = AnzModuleNochZuZeichnen - 1
         Next  'next modul
 
         If p_AnzahlModulverteiler1Stufe = 0 And p_AnzahlModulverteiler2Stufe = 0 Then
-            druckLinieVomCursor(270, 5, True)
+            DrawLine(270, 5, True)
             xWeg = letztesObjektPos.X - m_CursorX - 10
-            druckLinieVomCursor(0, xWeg, True)
+            DrawLine(0, xWeg, True)
             bewegeCursor(30, 7)
             m_CursorX += 7
             bewegeCursor(90, 2)
             bewegeCursor(270, 2)
-            druckLinieVomCursor(0, 3, True)
+            DrawLine(0, 3, True)
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3
             druckText("Erdung", x_mv2, y_mv2, m_fontSuperKlein)
         Else
-            druckLinieVomCursor(270, 5, True)
+            DrawLine(270, 5, True)
             xWeg = letztesObjektPos.X - m_CursorX
-            druckLinieVomCursor(0, xWeg, True)
+            DrawLine(0, xWeg, True)
         End If
 
         Return relevanteStrangPos

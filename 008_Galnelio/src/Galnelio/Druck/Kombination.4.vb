@@ -39,7 +39,7 @@ Partial Public Class Kombination
 
             '--- ohne Modulverteiler: Anschluss mit Pfeil zeichnen
             If p_AnzahlModulverteiler1Stufe = 0 And p_AnzahlModulverteiler2Stufe = 0 Then
-                zeichneLinie(180, 3.0F, True)
+                DrawLine(180, 3.0F, True)
                 bewegeCursor(90, 2.0F)
                 bewegeCursor(270, 2.0F)
                 zeichneLinieVon(m_CursorX - 15, m_CursorY, 0, 8.0F, True)
@@ -47,18 +47,18 @@ Partial Public Class Kombination
             End If
 
             If p_MaxAnzahlModuleProString < 5 Then
-                zeichneLinie(180, 13.0F, True)
+                DrawLine(180, 13.0F, True)
             End If
 
-            zeichneLinie(180, 4.0F, True)
+            DrawLine(180, 4.0F, True)
 
             startX = m_CursorX
             startY = m_CursorY
 
-            zeichneLinie(90, 2.0F, True)
-            zeichneLinie(180, 3.0F, True)
-            zeichneLinie(90, 2.0F, True)
-            zeichneLinie(180, 2.0F, True)
+            DrawLine(90, 2.0F, True)
+            DrawLine(180, 3.0F, True)
+            DrawLine(90, 2.0F, True)
+            DrawLine(180, 2.0F, True)
 
             '--- erste Modulreihe des Strings
             For modulNr = 1 To p_MaxAnzahlModuleProString
@@ -72,14 +72,14 @@ Partial Public Class Kombination
                 ' 9 and 10, and skips 4 to 8.
                 If modulNr = 3 And p_MaxAnzahlModuleProString > 4 Then
                     '--- Unterbrechung für ausgelassene Module
-                    zeichneLinie(180, 3.0F, True)
+                    DrawLine(180, 3.0F, True)
                     hoeheLuecke1 = 6
                     breiteLuecke1 = 2
                     posY = m_CursorY - hoeheLuecke1 / 2
                     m_g.FillRectangle(m_whiteBrush, m_CursorX, posY, breiteLuecke1, hoeheLuecke1)
                     zeichneLinieVon(m_CursorX, posY, 270, hoeheLuecke1, False)
                     zeichneLinieVon(m_CursorX + breiteLuecke1, posY, 270, hoeheLuecke1, False)
-                    zeichneLinie(180, 2.0F, True)
+                    DrawLine(180, 2.0F, True)
                 ElseIf Not (modulNr > 3 And modulNr + 1 < p_MaxAnzahlModuleProString) Then
                     ersterModulPos = druckeModul(strNo, modulNr, trafolos)
                 End If
@@ -96,24 +96,24 @@ Partial Public Class Kombination
                 AnzModuleNochZuZeichnen = AnzModuleNochZuZeichnen - 1
             Next
 
-            zeichneLinie(180, 3.0F, True)
-            zeichneLinie(270, 17.0F, True)
-            zeichneLinie(0, 7.0F, True)
-            zeichneLinie(90, 2.0F, True)
+            DrawLine(180, 3.0F, True)
+            DrawLine(270, 17.0F, True)
+            DrawLine(0, 7.0F, True)
+            DrawLine(90, 2.0F, True)
 
             If p_AnzahlModulverteiler1Stufe = 0 And p_AnzahlModulverteiler2Stufe = 0 Then
                 ' Without distributors the line stops 10 units short of the last object, which
                 ' leaves room for the connection symbol drawn after it.
                 leitungsLaenge = letztesObjektPos.X - m_CursorX - 10
-                zeichneLinie(0, leitungsLaenge, True)
+                DrawLine(0, leitungsLaenge, True)
                 bewegeCursor(30, 7.0F)
                 m_CursorX += 7
                 bewegeCursor(90, 2.0F)
                 bewegeCursor(270, 2.0F)
-                zeichneLinie(0, 3.0F, True)
+                DrawLine(0, 3.0F, True)
             Else
                 leitungsLaenge = letztesObjektPos.X - m_CursorX
-                zeichneLinie(0, leitungsLaenge, True)
+                DrawLine(0, leitungsLaenge, True)
             End If
 
             posX = m_CursorX - 2
@@ -125,10 +125,10 @@ Partial Public Class Kombination
             m_CursorX = startX
             m_CursorY = startY
 
-            zeichneLinie(270, 2.0F, True)
-            zeichneLinie(180, 3.0F, True)
-            zeichneLinie(270, 2.0F, True)
-            zeichneLinie(180, 2.0F, True)
+            DrawLine(270, 2.0F, True)
+            DrawLine(180, 3.0F, True)
+            DrawLine(270, 2.0F, True)
+            DrawLine(180, 2.0F, True)
 
             '--- zweite Modulreihe des Strings
             For modulNr = 1 To p_MaxAnzahlModuleProString
@@ -139,14 +139,14 @@ Partial Public Class Kombination
 
                 If modulNr = 3 And p_MaxAnzahlModuleProString > 4 Then
                     '--- Unterbrechung für ausgelassene Module
-                    zeichneLinie(180, 3.0F, True)
+                    DrawLine(180, 3.0F, True)
                     hoeheLuecke2 = 6
                     breiteLuecke2 = 2
                     posY = m_CursorY - hoeheLuecke2 / 2
                     m_g.FillRectangle(m_whiteBrush, m_CursorX, posY, breiteLuecke2, hoeheLuecke2)
                     zeichneLinieVon(m_CursorX, posY, 270, hoeheLuecke2, False)
                     zeichneLinieVon(m_CursorX + breiteLuecke2, posY, 270, hoeheLuecke2, False)
-                    zeichneLinie(180, 2.0F, True)
+                    DrawLine(180, 2.0F, True)
                 ElseIf Not (modulNr > 3 And modulNr + 1 < p_MaxAnzahlModuleProString) Then
                     zweiterModulPos = druckeModul(strNo + 1, modulNr, trafolos)
                 End If
@@ -160,9 +160,9 @@ Partial Public Class Kombination
                 AnzModuleNochZuZeichnen = AnzModuleNochZuZeichnen - 1
             Next
 
-            zeichneLinie(270, 5.0F, True)
-            zeichneLinie(0, 4.0F, True)
-            zeichneLinie(270, 2.0F, True)
+            DrawLine(270, 5.0F, True)
+            DrawLine(0, 4.0F, True)
+            DrawLine(270, 2.0F, True)
 
         End If
 
@@ -275,14 +275,14 @@ Partial Public Class Kombination
                 sBuf = "R2"
             End If
 
-            zeichneLinie(0, 7.0F, True)
+            DrawLine(0, 7.0F, True)
             bewegeCursor(30, 7.0F)
             m_CursorX += 7
             bewegeCursor(90, 2.0F)
             bewegeCursor(270, 2.0F)
             ' Each pole line is drawn on to the inverter's x position, whatever symbol precedes
             ' it.
-            zeichneLinie(0, WRPos.X - m_CursorX, True)
+            DrawLine(0, WRPos.X - m_CursorX, True)
             DrawString(sBuf, m_CursorX - 2, m_CursorY - 4, m_fontSuperKlein)
         Next
 

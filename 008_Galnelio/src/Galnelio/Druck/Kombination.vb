@@ -70,38 +70,38 @@ Partial Public Class Kombination
 
         If p_AnzEinspeisePhasen = 3 Then
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(33), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(33), m_CursorX - offsetX, s, m_fontSuperKlein)
             zeichneLeitung(90, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(44), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(44), m_CursorX - offsetX, s, m_fontSuperKlein)
             zeichneLeitung(90, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(35), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(35), m_CursorX - offsetX, s, m_fontSuperKlein)
             m_CursorY += 10
             zeichneLeitung(270, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(36), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(36), m_CursorX - offsetX, s, m_fontSuperKlein)
             zeichneLeitung(270, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(37), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(37), m_CursorX - offsetX, s, m_fontSuperKlein)
         Else
             groesse = m_g.MeasureString("", m_fontSuperKlein)
             Hoehe = groesse.Height
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(36), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(36), m_CursorX - offsetX, s, m_fontSuperKlein)
             zeichneLeitung(90, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(38), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(38), m_CursorX - offsetX, s, m_fontSuperKlein)
             m_CursorY += 5
             zeichneLeitung(270, 5, True)
             zeichneAnschlusspunkt(180, 2, m_blackPenDotted)
             s = m_CursorY - Hoehe / 2
-            zeichneText(holeText(37), m_CursorX - offsetX, s, m_fontSuperKlein)
+            DrawString(holeText(37), m_CursorX - offsetX, s, m_fontSuperKlein)
         End If
 
         ' Moving up by half the box height centres the inverter box on the grid connection line.
@@ -122,18 +122,18 @@ Partial Public Class Kombination
         strAusgabe = ""
         r = m_CursorX
         s = m_CursorY - 2
-        zeichneText(strAusgabe, r, s, m_fontSehrSehrGrossBold)
+        DrawString(strAusgabe, r, s, m_fontSehrSehrGrossBold)
 
         strAusgabe = ""
         r = m_CursorX + 8
         s = m_CursorY + widthFenster2 - 10
-        zeichneText(strAusgabe, r, s, m_fontSehrSehrGrossBold)
+        DrawString(strAusgabe, r, s, m_fontSehrSehrGrossBold)
 
         'Ausgabe des Inverterkopfs
         strAusgabe = CStr(holeText(39))
         r = m_CursorX - 6
         s = m_CursorY - 18
-        zeichneText(strAusgabe, r, s, m_fontSuperKlein)
+        DrawString(strAusgabe, r, s, m_fontSuperKlein)
 
         ' A new thin dashed pen is created on every call for the marker line under the header
         ' text.
