@@ -679,6 +679,13 @@ Namespace Galnelio.Druck
       m_g.Restore(state)
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet das Bild in das Rechteck, Seitenverhältnis gewahrt, oben links.
+    ''' </summary>
+    Public Sub doPrintImage(ByVal p_image As Image, ByVal p_rect As RectangleF)
+      doPrintImage(p_rect, p_image, Alignment.LinksOben, 0)
+    End Sub
+
     Public Sub doPrintImage(ByVal p_image As Image, ByVal p_x As Single, ByVal p_y As Single, ByVal p_width As Single, ByVal p_height As Single)
       If m_g Is Nothing OrElse p_image Is Nothing Then Return
       m_g.DrawImage(p_image, p_x, p_y, p_width, p_height)
