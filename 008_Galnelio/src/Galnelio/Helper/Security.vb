@@ -19,11 +19,11 @@ Public Class Security
     Public Shared Function getVersionsBezeichnung(ByVal p_enumVersionstypen As ModMelvaToLizenz.enumVersionstypen) As String
         Select Case p_enumVersionstypen
             Case ModMelvaToLizenz.enumVersionstypen.Demoversion
-                Return PVscout.Sprache.Sprache.getText("STR_429048")
+                Return Global.PVscout.Sprache.Sprache.getText("STR_429048")
             Case ModMelvaToLizenz.enumVersionstypen.Schulversion
-                Return PVscout.Sprache.Sprache.getText("STR_429090")
+                Return Global.PVscout.Sprache.Sprache.getText("STR_429090")
             Case ModMelvaToLizenz.enumVersionstypen.Vollversion
-                Return PVscout.Sprache.Sprache.getText("STR_429136")
+                Return Global.PVscout.Sprache.Sprache.getText("STR_429136")
         End Select
 
         ' Any other edition value gives an empty name.
@@ -32,11 +32,11 @@ Public Class Security
 
     Public Shared Function getDatumDesLizenzAblaufes() As String
         If ModMelvaToLizenz.getVersionstypKompilierung() = ModMelvaToLizenz.enumVersionstypen.Vollversion Then
-            Return PVscout.Sprache.Sprache.getText("STR_429178")
+            Return Global.PVscout.Sprache.Sprache.getText("STR_429178")
         Else
             ' Every edition other than the full version shows the same fixed expiry date, not one
             ' read from the registry.
-            Return String.Format(PVscout.Sprache.Sprache.getText("STR_429226"), New Date(2015, 1, 1))
+            Return String.Format(Global.PVscout.Sprache.Sprache.getText("STR_429226"), New Date(2015, 1, 1))
         End If
     End Function
 

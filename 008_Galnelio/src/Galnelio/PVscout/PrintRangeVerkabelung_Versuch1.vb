@@ -69,9 +69,9 @@ Namespace Galnelio.PVscout
         ''' are.
         ''' </summary>
         Public Sub initFonts()
-            m_fontsKey = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Bold)
-            m_fontsValue = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
-            m_fontsUnit = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
+            m_fontsKey = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Bold)
+            m_fontsValue = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
+            m_fontsUnit = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
         End Sub
 
         Private Function druckeVerkabelung(ByVal p_printingArea As RectangleF) As Boolean

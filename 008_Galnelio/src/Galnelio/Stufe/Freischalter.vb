@@ -7,7 +7,7 @@ Namespace Galnelio.Stufe
     Partial Public Class Freischalter
         Inherits Galnelio.Stufe.Stufe
 
-        Private m_Freischalter As PVscout.Artikel.Freischalter
+        Private m_Freischalter As Global.PVscout.Artikel.Freischalter
 
         Public Overrides Function GetSchema() As System.Xml.Schema.XmlSchema
             ' IXmlSerializable implementations return Nothing here.
@@ -19,7 +19,7 @@ Namespace Galnelio.Stufe
             ' Without an article no element is written, so reading the file back leaves the
             ' article unset.
             If Not (m_Freischalter Is Nothing) Then
-                writer.WriteStartElement(PVscout.Artikel.Freischalter.XMLTag)
+                writer.WriteStartElement(Global.PVscout.Artikel.Freischalter.XMLTag)
                 m_Freischalter.WriteXml(writer)
                 writer.WriteEndElement()
             End If
@@ -49,8 +49,8 @@ Namespace Galnelio.Stufe
                             ' ReadXml reads that element.
                             Case My.Resources.Bezeichnungen.Freischalter
                                 MyBase.ReadXml(reader)
-                            Case PVscout.Artikel.Freischalter.XMLTag
-                                m_Freischalter = New PVscout.Artikel.Freischalter
+                            Case Global.PVscout.Artikel.Freischalter.XMLTag
+                                m_Freischalter = New Global.PVscout.Artikel.Freischalter
                                 m_Freischalter.ReadXml(reader)
                             Case Else
                                 reader.ReadElementString()
@@ -79,7 +79,7 @@ Namespace Galnelio.Stufe
             If Not (p_objA.Freischalter Is Nothing) And (p_objB.Freischalter Is Nothing) Then Return False
             If (p_objA.Freischalter Is Nothing) And (p_objB.Freischalter Is Nothing) Then Return True
 
-            If Not PVscout.Artikel.Freischalter.Equals(p_objA.Freischalter, p_objB.Freischalter) Then Return False
+            If Not Global.PVscout.Artikel.Freischalter.Equals(p_objA.Freischalter, p_objB.Freischalter) Then Return False
             If p_objA.Anzahl <> p_objB.Anzahl Then Return False
 
             Return True
@@ -88,18 +88,18 @@ Namespace Galnelio.Stufe
         Public Shadows Function Copy() As Freischalter
             Try
                 If Me Is Nothing Then Return Nothing
-                Return New Freischalter(CType(Me.Freischalter, PVscout.Artikel.Freischalter), Me.Anzahl)
+                Return New Freischalter(CType(Me.Freischalter, Global.PVscout.Artikel.Freischalter), Me.Anzahl)
             Catch ex As Exception
                 Console.WriteLine(My.Resources.Environment.ExMerkeTechnischeEinzelheiten & ex.Message & "); exit Read()" & ex.StackTrace)
                 Return Nothing
             End Try
         End Function
 
-        Public Property Freischalter() As PVscout.Artikel.Freischalter
+        Public Property Freischalter() As Global.PVscout.Artikel.Freischalter
             Get
                 Return m_Freischalter
             End Get
-            Set(ByVal value As PVscout.Artikel.Freischalter)
+            Set(ByVal value As Global.PVscout.Artikel.Freischalter)
                 m_Freischalter = value
             End Set
         End Property

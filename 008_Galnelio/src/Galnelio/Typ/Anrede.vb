@@ -21,7 +21,7 @@ Partial Public Class Anrede
 
         ' ToString goes through this delegate, so replacing it changes how every salutation is
         ' displayed.
-        funcGetText = New delegateGetText(AddressOf PVscout.Sprache.Sprache.getText)
+        funcGetText = New delegateGetText(AddressOf Global.PVscout.Sprache.Sprache.getText)
     End Sub
 
 

@@ -29,7 +29,7 @@ Namespace Galnelio.Typ
             JEDE_DRITTE_DK = New GestellBelegung("gestellbelegung.jede_dritte_dk", 3)
             JEDE_VIERTE_DK = New GestellBelegung("gestellbelegung.jede_vierte_dk", 4)
             JEDE_FUENFTE_DK = New GestellBelegung("gestellbelegung.jede_fuenfte_dk", 5)
-            funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+            funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
         End Sub
 
 

@@ -24,7 +24,7 @@ Partial Public Class Verpolungsschutz
 
         NEIN = New Verpolungsschutz("Gatewt.Allgemein.TXT000203")
 
-        funcGetText = AddressOf PVscout.Sprache.Sprache.getText
+        funcGetText = AddressOf Global.PVscout.Sprache.Sprache.getText
     End Sub
 
     Public Shared Function getWRVerpolunsschutz() As Verpolungsschutz()
