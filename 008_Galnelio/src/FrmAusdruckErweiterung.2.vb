@@ -134,7 +134,7 @@ Partial Public Class FrmAusdruckErweiterung
     ' The custom page is included only when the logo path is filled in, and it is always listed
     ' before the photo section.
     If Not String.IsNullOrEmpty(Me.tbLogoPfad.Text) Then
-      l_liste.Add(New PrintRangeEigeneSeite())
+      l_liste.Add(New Galnelio.PVscout.PrintRangeEigeneSeite())
     End If
 
     Dim l_bildvorhanden As Boolean = False
@@ -150,7 +150,7 @@ Partial Public Class FrmAusdruckErweiterung
       Return l_liste.ToArray()
     End If
 
-    l_liste.Add(New PrintRangeFotos(ModPVscout.g_SettingsApplication))
+    l_liste.Add(New Galnelio.PVscout.PrintRangeFotos(ModPVscout.g_SettingsApplication))
 
     Return l_liste.ToArray()
 

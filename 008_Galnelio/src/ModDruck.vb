@@ -69,11 +69,11 @@ Module ModDruck
 
                 ' Only the first combination is printed, and only when the list exists and has at
                 ' least one entry.
-                If CType(p_Project, Projekt).Kombination IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen() IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen().Count > 0 AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0) IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0) IsNot Nothing Then
+                If CType(p_Project, Projekt).Kombination IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen() IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen().Count > 0 AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0) IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0) IsNot Nothing Then
                     ' The first combination is grouped right before its wirings and repeat counts
                     ' are handed to the range.
-                    CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).gruppieren()
-                    pPE.addPrintRage(New PrintRangeAuslegung(CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).getVerschaltungen(False), CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft, True, False))
+                    CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).gruppieren()
+                    pPE.addPrintRage(New Galnelio.PVscout.PrintRangeAuslegung(CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).getVerschaltungen(False), CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft, True, False))
                 End If
 
             End If
@@ -96,8 +96,8 @@ Module ModDruck
                 Dim sum As Integer = 0
                 ' `getVerschaltungen(True)` feeds the loop; null entries are skipped without
                 ' touching the counter.
-                If CType(p_Project, Projekt).Kombination IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0) IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0) IsNot Nothing Then
-                    For Each mKombi As Verschaltung In CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).getVerschaltungen(True)
+                If CType(p_Project, Projekt).Kombination IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0) IsNot Nothing AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0) IsNot Nothing Then
+                    For Each mKombi As Verschaltung In CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).getVerschaltungen(True)
                         Dim anzahl As Integer
                         Dim index As Integer
                         If mKombi Is Nothing Then Continue For
@@ -105,7 +105,7 @@ Module ModDruck
                         ' The position comes from the list returned with `False`, because
                         ' `m_listVerschaltungenWieOft` is indexed by that list and not by the one
                         ' being looped over.
-                        index = CType(CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombination(0), Kombination.Data).getVerschaltungen(False).IndexOf(mKombi)
+                        index = CType(CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombination(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False).IndexOf(mKombi)
 
                         ' Printing one plan per group of identical wirings depends on the running
                         ' counter `sum`. When the first member of a group is reached with `sum` at
@@ -114,10 +114,10 @@ Module ModDruck
                         ' print the first wiring with anzahl 3, skip the next two (`sum` goes 2 →
                         ' 1 → 0), and print the fourth with anzahl 1. This only works if members
                         ' of a group follow each other in the `getVerschaltungen(True)` order.
-                        If sum = 0 AndAlso CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index) > 1 Then
-                            anzahl = CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index)
+                        If sum = 0 AndAlso CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index) > 1 Then
+                            anzahl = CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index)
                             sum = anzahl - 1
-                        ElseIf CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index) = 1 Then
+                        ElseIf CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).m_listVerschaltungenWieOft(index) = 1 Then
                             anzahl = 1
                             sum = 0
                         Else
@@ -127,7 +127,7 @@ Module ModDruck
 
                         ' The plan receives the position in the ungrouped list, plus the number of
                         ' identical wirings it stands for.
-                        pPE.addPrintRage(New PrintRangeDCPlan(mKombi, True, CType(p_Project, Projekt), index, anzahl))
+                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(mKombi, True, CType(p_Project, Projekt), index, anzahl))
                     Next
                 End If
 
@@ -137,7 +137,7 @@ Module ModDruck
                 If p_Project IsNot Nothing Then
                     If CType(p_Project, Projekt).ACAnschlussplan IsNot Nothing Then
                         ' No AC page is added when the project has no AC connection plan.
-                        pPE.addPrintRage(New PrintRangeACPlan(True, CType(p_Project, Projekt)))
+                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeACPlan(True, CType(p_Project, Projekt)))
                     End If
                 End If
             End If
@@ -198,14 +198,14 @@ Module ModDruck
                 ' No parts list is printed without an offer bill of materials; the trailing
                 ' `False` leaves out prices.
                 If CType(p_Project, Projekt).getStuecklisteAngebot() IsNot Nothing Then
-                    pPE.addPrintRage(New PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), False))
+                    pPE.addPrintRage(New Galnelio.PVscout.PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), False))
                 End If
             End If
             If CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMateriallisteMitPreise) Then
                 If CType(p_Project, Projekt).getStuecklisteAngebot() IsNot Nothing Then
                     ' Same list as above but with prices. If both options are chosen, both
                     ' versions are printed.
-                    pPE.addPrintRage(New PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), True))
+                    pPE.addPrintRage(New Galnelio.PVscout.PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), True))
                 End If
             End If
 
@@ -386,8 +386,8 @@ Module ModDruck
                 If CType(p_Project, Projekt).Kombination IsNot Nothing Then
                     ' Monitoring needs a first combination, and the page is skipped when there is
                     ' none.
-                    If CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombination(0) IsNot Nothing Then
-                        pPE.addPrintRage(New PrintRangeMonitoring(AusdruckSW, CType(CType(CType(p_Project, Projekt).Kombination, Kombination.DataList).getKombination(0), Kombination.Data)))
+                    If CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombination(0) IsNot Nothing Then
+                        pPE.addPrintRage(New PrintRangeMonitoring(AusdruckSW, CType(CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList).getKombination(0), Galnelio.Auslegung.Kombination.Data)))
                     End If
                 End If
             End If
@@ -436,7 +436,7 @@ Module ModDruck
                             ' When only the parts list is wanted, this makes sure at least one
                             ' price-free parts list is printed. It applies only to the printer or
                             ' preview path; the PDF path never reaches this check.
-                            pPE.addPrintRage(New PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), False))
+                            pPE.addPrintRage(New Galnelio.PVscout.PrintRangeMaterialliste(True, CType(CType(p_Project, Projekt).getStuecklisteAngebot(), Galnelio.Stueckliste.BillOfMaterials), False))
                         End If
                     End If
                 End If
@@ -727,8 +727,8 @@ Module ModDruck
         Dim lPages As List(Of PrintRange)
         Dim auswahl As Boolean
         Dim druckeGesamtErtrag As Boolean
-        Dim ersteKombination As Kombination.Data
-        Dim k As Kombination.DataList
+        Dim ersteKombination As Galnelio.Auslegung.Kombination.Data
+        Dim k As Galnelio.Auslegung.Kombination.DataList
         Dim listeStandorte As Galnelio.StandortListe
 
         ' Returns `Nothing` for a missing project; otherwise returns an array with exactly one
@@ -738,14 +738,14 @@ Module ModDruck
 
             listeStandorte = ModPVscout.g_StandortListe
 
-            k = CType(CType(p_Project, Projekt).Kombination, Kombination.DataList)
+            k = CType(CType(p_Project, Projekt).Kombination, Galnelio.Auslegung.Kombination.DataList)
 
             'Aktuell keine Auslegung vorhanden?
             ersteKombination = Nothing
             If Not k Is Nothing Then
                 ' Without a design, `ersteKombination` stays `Nothing` and the summary is built
                 ' without design data.
-                ersteKombination = CType(k.getKombination(0), Kombination.Data)
+                ersteKombination = CType(k.getKombination(0), Galnelio.Auslegung.Kombination.Data)
             End If
 
             If lPages Is Nothing Then
@@ -766,7 +766,7 @@ Module ModDruck
             ' here.
             auswahl = True
 
-            lPages.Add(New PrintRangeZusammenfassung( _
+            lPages.Add(New Galnelio.PVscout.PrintRangeZusammenfassung( _
                         auswahl, _
                         auswahl, _
                         auswahl, _
@@ -823,7 +823,7 @@ Module ModDruck
             lPages = New List(Of PrintRange)
         End If
 
-        lPages.Add(New PrintRangeErtragsminderung( _
+        lPages.Add(New Galnelio.PVscout.PrintRangeErtragsminderung( _
             CType(CType(p_Standort, Galnelio.Standort.Standort).ID, String), _
             CType(CType(p_Standort, Galnelio.Standort.Standort).Filename, String), _
             CType(listeStandorte.getOrtFromID(CType(CType(p_Standort, Galnelio.Standort.Standort).ID, String)), String), _
@@ -887,7 +887,7 @@ Module ModDruck
         Dim lPages As List(Of PrintRange)
 
         lPages = New List(Of PrintRange)
-        lPages.Add(New PrintRangeMonitoring(AusdruckSW, CType(CType(ModPVscout.g_projekt.Kombination, Kombination.DataList).getKombination(0), Kombination.Data)))
+        lPages.Add(New PrintRangeMonitoring(AusdruckSW, CType(CType(ModPVscout.g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombination(0), Galnelio.Auslegung.Kombination.Data)))
 
         Return lPages.ToArray()
 
@@ -908,7 +908,7 @@ Module ModDruck
         ' A free-text page is added only when the text is not empty.
         If Not String.IsNullOrEmpty(CType(CType(CType(p_Project, Projekt).DruckdatenEigeneSeiten, DruckdatenEigeneSeiten).Freitext, String)) Then
             lPages = New List(Of PrintRange)
-            lPages.Add(New PrintRangeEigeneSeite())
+            lPages.Add(New Galnelio.PVscout.PrintRangeEigeneSeite())
         End If
 
         gefunden = False
@@ -926,7 +926,7 @@ Module ModDruck
             If lPages Is Nothing Then
                 lPages = New List(Of PrintRange)
             End If
-            lPages.Add(New PrintRangeFotos(AusdruckSW))
+            lPages.Add(New Galnelio.PVscout.PrintRangeFotos(AusdruckSW))
         End If
 
         ' `Nothing` when neither free text nor images exist.

@@ -427,6 +427,18 @@ Partial Public Class PrintRangeACPlan
     ''' Alle Variablen außer Projekt zurück setzen
     ''' </summary>
     ''' <remarks></remarks>
+    ''' <summary>
+    ''' Der AC-Anschlussplan des Projekts; p_SeiteACPlan wählt die Seiten, die nach reset()
+    ''' gedruckt werden.
+    ''' </summary>
+    Public Sub New(ByVal p_SeiteACPlan As Boolean, ByVal p_Projekt As Projekt)
+        m_SeiteACPlan = p_SeiteACPlan
+        m_Projekt = p_Projekt
+        initFonts()
+        declareFonts()
+        declarePens()
+    End Sub
+
     Public Overrides Sub reset()
 
         Me.m_aktuelleUnterseite_ACPlan = 0

@@ -77,6 +77,17 @@ Public Class PrintRangeMaterialliste
     ''' Starts the list again from the first item. The page is printed only when
     ''' m_SeiteMateriallisteVorgabe is set, because allow_Materialliste always returns True.
     ''' </summary>
+    ''' <summary>
+    ''' Die Materialliste der Stückliste, auf Wunsch mit Preisen; p_Vorgabe wählt die Seite, die
+    ''' nach reset() gedruckt wird.
+    ''' </summary>
+    Public Sub New(ByVal p_Vorgabe As Boolean, ByVal p_Artikelliste As Stueckliste.BillOfMaterials, ByVal p_printMitPreisen As Boolean)
+        m_SeiteMateriallisteVorgabe = p_Vorgabe
+        m_Artikelliste = p_Artikelliste
+        m_printMitPreisen = p_printMitPreisen
+        initFonts()
+    End Sub
+
     Public Overrides Sub reset()
 
         m_AktuellerArtikelIndex = 0
