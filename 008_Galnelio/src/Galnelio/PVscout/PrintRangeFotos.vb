@@ -9,6 +9,9 @@ Namespace Galnelio.PVscout
 
     Public Class PrintRangeFotos
         Inherits Galnelio.Druck.PrintRange
+
+        ''' <summary>Textschlüssel der Überschrift der Fotoseiten.</summary>
+        Private Const FRAGE_PRINT_TITEL As String = "FRAGE_PRINT_TITEL"
         Private m_Seite1 As Boolean
         Private m_ScharzWeiß As Boolean
         Private m_Seite2 As Boolean
