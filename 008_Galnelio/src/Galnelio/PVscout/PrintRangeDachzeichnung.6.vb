@@ -36,6 +36,78 @@ Namespace Galnelio.PVscout
       drucke_Dachzeichnung_Items_Spezial(p_startPT, p_arrDachpunkte, p_arrItempunkte, Nothing, Nothing, Nothing, p_SolidBrushItemFill, p_PenItemBorder, p_faktor, p_checkSchnittmenge, p_Bemassung, p_BemassungsArt, p_ZweiteFarbe)
     End Sub
 
+#Region "Legende"
+
+    Private Function TranslateText(ByVal p_PrintEngine As PrintEngine, ByVal p_TextNummer As Integer) As String
+      Return p_PrintEngine.getText(p_TextNummer)
+    End Function
+
+    ''' <summary>
+    ''' Druckt den Text in den Bereich und gibt seine Größe zurück.
+    ''' </summary>
+    Private Function PrintText(ByVal p_PrintEngine As PrintEngine, ByVal p_Text As String, ByVal p_Font As Font, ByVal p_Brush As Brush, ByVal p_Bereich As RectangleF, ByVal p_Alignment As Galnelio.Druck.PrintEngine.Alignment) As SizeF
+      Return p_PrintEngine.doPrintTextAndMeasure(p_Text, p_Font, p_Brush, p_Bereich, p_Alignment)
+    End Function
+
+    Private Function MeasureText(ByVal p_PrintEngine As PrintEngine, ByVal p_TextNummer As Integer, ByVal p_Font As Font, ByVal p_Breite As Single) As SizeF
+      Return p_PrintEngine.MeasureString(p_PrintEngine.getText(p_TextNummer), p_Font, p_Breite)
+    End Function
+
+    ''' <summary>
+    ''' Druckt die Überschrift des Legendenbereichs und gibt die Höhe zurück, um die der Bereich
+    ''' danach nach unten rückt.
+    ''' </summary>
+    Private Function GetBreiteEingabeinfobereich(ByVal p_PrintEngine As PrintEngine, ByVal p_auchDrucken As Boolean, ByVal p_Bereich As RectangleF, ByVal p_Text As String, ByVal p_Font As Font) As Single
+      Dim groesse As SizeF = p_PrintEngine.MeasureString(p_Text, p_Font, p_Bereich.Width)
+      If p_auchDrucken Then
+        p_PrintEngine.doPrintText(p_Text, p_Font, New RectangleF(p_Bereich.X, p_Bereich.Y, p_Bereich.Width, groesse.Height), Galnelio.Druck.PrintEngine.Alignment.LinksOben)
+      End If
+      Return groesse.Height + 1
+    End Function
+
+    Private Function PrintBereich(ByVal p_PrintEngine As PrintEngine, ByVal p_Bereich As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+      Return p_PrintEngine.transformRectangleF(p_Bereich, p_dx, p_dy)
+    End Function
+
+    ''' <summary>
+    ''' Farbfeld der Legende: Seitenfarbe, darauf das Muster des Pinsels, schwarz umrandet.
+    ''' </summary>
+    Private Sub PrintHatchRectangle(ByVal p_PrintEngine As PrintEngine, ByVal p_Brush As Brush, ByVal p_Hintergrund As Color, ByVal p_x As Single, ByVal p_y As Single, ByVal p_Breite As Single, ByVal p_Hoehe As Single)
+      p_PrintEngine.doPrintRectangle(New SolidBrush(p_Hintergrund), p_x, p_y, p_Breite, p_Hoehe)
+      p_PrintEngine.doPrintRectangle(p_Brush, p_x, p_y, p_Breite, p_Hoehe)
+      p_PrintEngine.doPrintRectangle(New Pen(Color.Black, 0.1F), p_x, p_y, p_Breite, p_Hoehe)
+    End Sub
+
+    Private ReadOnly Property GetDefaultFont() As Font
+      Get
+        Return m_FontInfoblock
+      End Get
+    End Property
+
+    Private Function GetUeberschriftFont() As Font
+      Return m_FontBlockUeberschrift
+    End Function
+
+    Private ReadOnly Property GetSchriftFarbe() As Color
+      Get
+        Return Color.Black
+      End Get
+    End Property
+
+    Private Function GetPageColor() As Color
+      Return Color.White
+    End Function
+
+    Private Function GetRandFarbe() As Color
+      Return m_colDachRand
+    End Function
+
+    Private Function GetStrangFarbe() As Color
+      Return m_colStrangverschaltung
+    End Function
+
+#End Region
+
   End Class
 
 End Namespace
