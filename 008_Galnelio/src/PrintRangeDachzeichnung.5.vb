@@ -71,7 +71,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' This runs after drawing so the edge line is converted to grayscale too.
         If istGraustufendruck() Then
-            Return CType(PrintEngine.konvertiereInGraustufen(GemoddeltesModulbild), Bitmap)
+            Return CType(PrintEngine.getSchwarzWeisBild(GemoddeltesModulbild), Bitmap)
         End If
 
         Return GemoddeltesModulbild

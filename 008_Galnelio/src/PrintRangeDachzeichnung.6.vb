@@ -114,9 +114,9 @@ Partial Public Class PrintRangeDachzeichnung
             If istModulfeld Then
                 ' Module fields are numbered from 1 again after the roof objects. Example: with 3
                 ' roof objects, i = 3 is titled as field 1.
-                text = uebersetze("") & (i - anzahlDachobjekte + 1).ToString()
+                text = getText("") & (i - anzahlDachobjekte + 1).ToString()
             Else
-                text = uebersetze("") & (i + 1).ToString()
+                text = getText("") & (i + 1).ToString()
             End If
 
             rc = New RectangleF(p_printingArea.Left, aktuellerY, p_printingArea.Width, 0.0F)

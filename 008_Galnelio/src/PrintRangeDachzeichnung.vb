@@ -27,7 +27,7 @@ Partial Public Class PrintRangeDachzeichnung
             ' The page count of the section is registered before the page is drawn, and its
             ' drawing state is passed back to setMultiSeitenDrucken once it is finished.
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(9), SeitenAnzahl_Gesamtansicht)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Gesamtansicht)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Gesamtansicht)) Then
                 m_SeiteGesamtansichtDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(9), SeitenAnzahl_Gesamtansicht, m_SeiteGesamtansichtDrucken)
             End If
@@ -36,7 +36,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteAluGridDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(9), SeitenAnzahl_Gesamtansicht)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.AluGrid)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.AluGrid)) Then
                 m_SeiteAluGridDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(9), SeitenAnzahl_Gesamtansicht, m_SeiteGesamtansichtDrucken)
             End If
@@ -45,7 +45,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteDachhakenrasterDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(10), SeitenAnzahl_Dachhakenraster)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Dachhakenraster)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Dachhakenraster)) Then
                 m_SeiteDachhakenrasterDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(10), SeitenAnzahl_Dachhakenraster, m_SeiteDachhakenrasterDrucken)
             End If
@@ -54,7 +54,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteDachBallastgegenAbheben) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(20), SeitenAnzahl_DachBallastabheben)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Dachhakenraster)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Dachhakenraster)) Then
                 m_SeiteDachBallastgegenAbheben = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(20), SeitenAnzahl_DachBallastabheben, m_SeiteDachBallastgegenAbheben)
             End If
@@ -63,7 +63,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteVerschattungDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(11), SeitenAnzahl_Verschattung)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Verschattung)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Verschattung)) Then
                 m_SeiteVerschattungDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(11), SeitenAnzahl_Verschattung, m_SeiteVerschattungDrucken)
             End If
@@ -86,7 +86,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteBemassungAbsolutAussenDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(15), SeitenAnzahl_BemassungAbsolutAussen)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstAbsolutAusserhalb)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstAbsolutAusserhalb)) Then
                 m_SeiteBemassungAbsolutAussenDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(15), SeitenAnzahl_BemassungAbsolutAussen, m_SeiteBemassungAbsolutAussenDrucken)
             End If
@@ -95,7 +95,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteBemassungAbsolutInnenDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(13), SeitenAnzahl_BemassungAbsolutInnen)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstAbsolutInnerhalb)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstAbsolutInnerhalb)) Then
                 m_SeiteBemassungAbsolutInnenDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(13), SeitenAnzahl_BemassungAbsolutInnen, m_SeiteBemassungAbsolutInnenDrucken)
             End If
@@ -104,7 +104,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteBemassungAussenabmessungenDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(14), SeitenAnzahl_BemassungAussenabmessungen)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemassungAussenabmessungen)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemassungAussenabmessungen)) Then
                 m_SeiteBemassungAussenabmessungenDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(14), SeitenAnzahl_BemassungAussenabmessungen, m_SeiteBemassungAussenabmessungenDrucken)
             End If
@@ -114,7 +114,7 @@ Partial Public Class PrintRangeDachzeichnung
         'Relativ Aussen
         If (m_SeiteBemassungRelativAussenDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(16), SeitenAnzahl_BemassungRelativAussen)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstRelativAusserhalb)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.BemasstRelativAusserhalb)) Then
                 m_SeiteBemassungRelativAussenDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(16), SeitenAnzahl_BemassungRelativAussen, m_SeiteBemassungRelativAussenDrucken)
             End If
@@ -134,7 +134,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         If (m_SeiteStrangverschaltungDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(4), SeitenAnzahl_StrangverschaltungDeckblatt)
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Strangverschaltung)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, False), aktuelleSeiteopt, False, m_DDZ), m_DDZ, DachSeite.Strangverschaltung)) Then
                 m_SeiteStrangverschaltungDrucken = False
                 ' Whether the wiring page follows is decided here and overwrites any earlier value
                 ' of its flag. It is set only when the cable list exists and has at least one
@@ -155,7 +155,7 @@ Partial Public Class PrintRangeDachzeichnung
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(4), SeitenAnzahl_StrangverschaltungVerkabelung)
             ' The title text is passed explicitly here, and the last argument to doPrintFrame is
             ' Nothing instead of m_DDZ.
-            If (druckeSeite(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText("Strangverschaltung (Verdrahtung)"), m_DDZ, False), aktuelleSeiteopt, False, Nothing), m_DDZ, DachSeite.StrangverschaltungVerkabelung)) Then
+            If (drucke_DachzeichnungSkizze(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText("Strangverschaltung (Verdrahtung)"), m_DDZ, False), aktuelleSeiteopt, False, Nothing), m_DDZ, DachSeite.StrangverschaltungVerkabelung)) Then
                 m_SeiteStrangverschaltungVerkabelungDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(4), SeitenAnzahl_StrangverschaltungVerkabelung, m_SeiteStrangverschaltungVerkabelungDrucken)
             End If

@@ -36,7 +36,7 @@ Namespace Galnelio.PVscout
 
       dummyHoehe = p_printingArea.Height
 
-      dummy = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(L.Tools.Translate(36742)), FontUeberschrift)
+      dummy = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(getText(36742)), FontUeberschrift)
 
       p_printingArea = PrintEngine.transformRectangleF(p_printingArea, 0, dummy)
 
@@ -45,7 +45,7 @@ Namespace Galnelio.PVscout
       p_printingArea.Width += 1
 
       ' One line height in FontInfozeile600, used as the unit for advancing between fields.
-      size_dummy = PrintEngine.MeasureString(L.Tools.Translate(36578), FontInfozeile600, 100)
+      size_dummy = PrintEngine.MeasureString(getText(36578), FontInfozeile600, 100)
 
       dummyReferenzAbstand = size_dummy.Height
 
@@ -65,9 +65,9 @@ Namespace Galnelio.PVscout
         ' With hook gear the text also shows the size plus 0.24 in X and 0.28 in Y, so 1.587 also
         ' prints as 1.827.
         If TypeOf p_DDZ.Gestellsystem Is Global.PVscout.Gestellsystem.Welvotia.Garleren AndAlso DirectCast(p_DDZ.Gestellsystem, Global.PVscout.Gestellsystem.Welvotia.Garleren).MitHakengetriebe Then
-          size_dummy = PrintEngine.doPrintTextAndMeasure(String.Format(PrintEngine.getText(L.Tools.Translate(36796)), betrag_Abstaende, betrag_AbstaendeY, betrag_Abstaende + 0.24, betrag_AbstaendeY + 0.28), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+          size_dummy = PrintEngine.doPrintTextAndMeasure(String.Format(PrintEngine.getText(getText(36796)), betrag_Abstaende, betrag_AbstaendeY, betrag_Abstaende + 0.24, betrag_AbstaendeY + 0.28), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
         Else
-          size_dummy = PrintEngine.doPrintTextAndMeasure(String.Format(PrintEngine.getText(L.Tools.Translate(36894)), betrag_Abstaende, betrag_AbstaendeY), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+          size_dummy = PrintEngine.doPrintTextAndMeasure(String.Format(PrintEngine.getText(getText(36894)), betrag_Abstaende, betrag_AbstaendeY), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
         End If
 
         dummyAbstandy = size_dummy.Height
@@ -86,7 +86,7 @@ Namespace Galnelio.PVscout
 
       Next
 
-      size_dummy = PrintEngine.doPrintTextAndMeasure(PrintEngine.getText(L.Tools.Translate(36994)), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
+      size_dummy = PrintEngine.doPrintTextAndMeasure(PrintEngine.getText(getText(36994)), FontInfozeile600, New SolidBrush(Color.Black), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.Links)
       dummyAbstandy = size_dummy.Height
 
       p_printingArea.Y += dummyAbstandy
@@ -109,11 +109,11 @@ Namespace Galnelio.PVscout
       Dim dummyRectF As RectangleF
 
       ' This only seeds dummyY; both branches below replace it.
-      sizefDummy = PrintEngine.Graphics.MeasureString(L.Tools.Translate(4770), m_FontFusszeileDachhaken)
+      sizefDummy = PrintEngine.Graphics.MeasureString(getText(4770), m_FontFusszeileDachhaken)
 
       dummyY = sizefDummy.Height
 
-      headerText = PrintEngine.getText(L.Tools.Translate(37076))
+      headerText = PrintEngine.getText(getText(37076))
 
       ' dummyErhoehung stays 0, so it shifts neither footer box.
       dummyErhoehung = 0
@@ -264,7 +264,7 @@ Namespace Galnelio.PVscout
 
         newFont = New Font(dummyFont.FontFamily, dummySingle, dummyFont.Style)
 
-        textSize = PrintEngine.MeasureString(L.Tools.Translate(37126), newFont, textRect.Width)
+        textSize = PrintEngine.MeasureString(getText(37126), newFont, textRect.Width)
 
         If dummyRect.Width >= textSize.Width AndAlso dummyRect.Height >= textSize.Height Then
           bPrintText = True
@@ -279,16 +279,16 @@ Namespace Galnelio.PVscout
 
       Dim gemesseneGroesse As SizeF
 
-      gemesseneGroesse = PrintEngine.MeasureString(L.Tools.Translate(37126), newFont, p_pathObjekt.GetBounds().Width)
+      gemesseneGroesse = PrintEngine.MeasureString(getText(37126), newFont, p_pathObjekt.GetBounds().Width)
       textRect.Width = gemesseneGroesse.Width
 
-      gemesseneGroesse = PrintEngine.MeasureString(L.Tools.Translate(37126), newFont, p_pathObjekt.GetBounds().Width)
+      gemesseneGroesse = PrintEngine.MeasureString(getText(37126), newFont, p_pathObjekt.GetBounds().Width)
       textRect.Height = gemesseneGroesse.Height
 
-      gemesseneGroesse = PrintEngine.MeasureString(L.Tools.Translate(362), newFont, p_pathObjekt.GetBounds().Width)
+      gemesseneGroesse = PrintEngine.MeasureString(getText(362), newFont, p_pathObjekt.GetBounds().Width)
       textRectRechts.Width = gemesseneGroesse.Width
 
-      gemesseneGroesse = PrintEngine.MeasureString(L.Tools.Translate(362), newFont, p_pathObjekt.GetBounds().Width)
+      gemesseneGroesse = PrintEngine.MeasureString(getText(362), newFont, p_pathObjekt.GetBounds().Width)
       textRectRechts.Height = gemesseneGroesse.Height
 
       ' The left label starts 80 % of its own width left of the item, and the right label starts
@@ -302,9 +302,9 @@ Namespace Galnelio.PVscout
       textRectRechts.Y = CSng(p_pathObjekt.GetBounds().Y + Math.Max(textRect.Height, textRectRechts.Height) * 1.5)
 
       ' Beschriftung der Dachzeichnungsitems Strangverschaltung ausdrucken
-      PrintEngine.doPrintText(L.Tools.Translate(37126), newFont, p_brushFillRegion, textRect, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
+      PrintEngine.doPrintText(getText(37126), newFont, p_brushFillRegion, textRect, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
 
-      PrintEngine.doPrintText(L.Tools.Translate(362), newFont, p_brushFillRegion, textRectRechts, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
+      PrintEngine.doPrintText(getText(362), newFont, p_brushFillRegion, textRectRechts, Galnelio.Druck.PrintEngine.Alignment.MittezuMitte)
 
     End Sub
 

@@ -108,6 +108,55 @@ Namespace Galnelio.PVscout
 
 #End Region
 
+#Region "Seiten, Schriften, Farben"
+
+    ''' <summary>
+    ''' Titel einer Seite der Dachzeichnung: steht auf der ersten Seite des Bereichs und, mit
+    ''' p_immer, auf jeder (PrintEngine.getHauptUeberschriftBySeite).
+    ''' </summary>
+    Private Function getSeitenTitel(ByVal p_Titel As String, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_immer As Boolean) As String
+      Return Galnelio.PVscout.PrintEngine.getHauptUeberschriftBySeite(p_Titel, p_immer OrElse PrintEngine.isCurrentPageFirstPageInRage())
+    End Function
+
+    ''' <summary>Schwarzweißdruck, wie beim Anlegen angegeben.</summary>
+    Private Function istGraustufendruck() As Boolean
+      Return m_schwarzweiss
+    End Function
+
+    Private ReadOnly Property FontStandard() As Font
+      Get
+        Return m_FontInfoblock
+      End Get
+    End Property
+
+    Private ReadOnly Property FontFat() As Font
+      Get
+        Return m_FontBlockUeberschrift
+      End Get
+    End Property
+
+    Private ReadOnly Property FontUeberschrift() As Font
+      Get
+        Return m_FontBlockUeberschrift
+      End Get
+    End Property
+
+    Private ReadOnly Property FontInfozeile600() As Font
+      Get
+        Return m_FontFusszeileDachhaken
+      End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Farbe als Grauwert gleicher Helligkeit (0,299 R + 0,587 G + 0,114 B), Alpha bleibt.
+    ''' </summary>
+    Private Function Graustufe(ByVal p_Farbe As Color) As Color
+      Dim grau As Integer = CInt(0.299 * p_Farbe.R + 0.587 * p_Farbe.G + 0.114 * p_Farbe.B)
+      Return Color.FromArgb(p_Farbe.A, grau, grau, grau)
+    End Function
+
+#End Region
+
   End Class
 
 End Namespace
