@@ -23,20 +23,20 @@ Partial Public Class PrintRangeACPlan
         Dim l_Schleife As Integer
         Dim l_i As Integer
 
-        druckeTabellenKopf(m_PrintEngine.getText("AnzahlUnterverteilungen"), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
+        druckeTabellenKopf(PrintEngine.getText("AnzahlUnterverteilungen"), p_rect.Width, New PointF(p_rect.X, p_rect.Y), True)
 
         'Position und Weite der einzelnen Spalten
         Dim l_x_posBeschriftung As Single = p_rect.X
         Dim l_x_posText As Single = p_rect.X + Me.mmToDruckbereich(2.0F)
         ' The row height is the measured height of one line in the regular 10 pt font.
-        l_SizeInpText = m_PrintEngine.MeasureString("", m_fontArial10Regular)
+        l_SizeInpText = PrintEngine.MeasureString("", m_fontArial10Regular)
         Dim l_zeilenhoehe As Single = l_SizeInpText.Height
         ' These are widths relative to p_rect.X, in a 5:2:1 split for label, value and unit. A
         ' width of 800 gives 500, 200 and 100.
         Dim l_x_posVerbindung As Single = p_rect.Width * 5 / 8
         Dim l_x_posAnzahl As Object = p_rect.Width * 2 / 8
         Dim l_breiteEinheit As Object = p_rect.Width / 8
-        l_beschriftung = m_PrintEngine.getText("")
+        l_beschriftung = PrintEngine.getText("")
 
         l_listeUV = Nothing
         ' The cast throws InvalidCastException if AnschlussPlan is not an ACAnschlussPlan.
@@ -56,26 +56,26 @@ Partial Public Class PrintRangeACPlan
                         If m_Projekt.AnschlussPlan.Unterverteilungen(l_Schleife) = l_listeUV(l_i).TypIndex Then
 
                             'Type erkannt -> Ausgabe
-                            druckeText(m_PrintEngine.getText("") & "" & CStr(l_i + 1) & "" & l_beschriftung & "" & CStr(l_listeUV(l_i).TypIndex + 1) & "" & m_PrintEngine.getText("") & "", m_fontArial10Bold, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(PrintEngine.getText("") & "" & CStr(l_i + 1) & "" & l_beschriftung & "" & CStr(l_listeUV(l_i).TypIndex + 1) & "" & PrintEngine.getText("") & "", m_fontArial10Bold, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Anzahl.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Leistung.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
                             'Verbindung
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(ItemUnterverteilung.getVerbindungstext(l_listeUV(l_i).Verbindungen), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl + l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Typ.Name, m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl + l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, False)
                             druckeText(l_listeUV(l_i).Nennstrom.ToString(""), m_fontArial10Regular, Brushes.Black, l_x_posBeschriftung + l_x_posVerbindung, m_CursorY, CSng(l_x_posAnzahl), l_zeilenhoehe, Alignment.RechtsMitte, False)
-                            druckeText(m_PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
+                            druckeText(PrintEngine.getText(""), m_fontArial10Regular, Brushes.Black, CSng(l_x_posBeschriftung + l_x_posVerbindung + l_x_posAnzahl), m_CursorY, CSng(l_breiteEinheit), l_zeilenhoehe, Alignment.LinksMitte, True)
 
                             neueZeile(0)
                         End If
@@ -91,9 +91,9 @@ Partial Public Class PrintRangeACPlan
     ''' line drawn earlier beneath it.
     ''' </summary>
     Private Sub zeichneUV(ByVal p_pen As Pen, ByVal p_brush_black As Brush, ByVal p_rechteck As Rectangle, ByVal p_beschriftungUV As String, ByVal p_sfCenter As StringFormat)
-        m_PrintEngine.doPrintRectangle(Brushes.White, p_rechteck)
-        m_PrintEngine.doPrintRectangle(p_pen, p_rechteck)
-        m_PrintEngine.doPrintText(p_beschriftungUV, m_Druck_ACAnschlussplan_Beschriftung_Klein, p_brush_black, p_rechteck, p_sfCenter)
+        PrintEngine.doPrintRectangle(Brushes.White, p_rechteck)
+        PrintEngine.doPrintRectangle(p_pen, p_rechteck)
+        PrintEngine.doPrintText(p_beschriftungUV, m_Druck_ACAnschlussplan_Beschriftung_Klein, p_brush_black, p_rechteck, p_sfCenter)
     End Sub
 
     Private Sub zeichneLinieUndBeschriftungZwischenUVundHV(ByVal p_pen As Pen, ByVal p_ptsLinieUVEndeHV As PointF, ByVal p_y_pos As Single, ByVal p_height As Single, ByVal p_beschriftungverbindung As String)
@@ -104,19 +104,19 @@ Partial Public Class PrintRangeACPlan
         ' l_x is half the span, so a line from 100 to 300 gives l_x = 100 and a midpoint at 200.
         l_x = (p_ptsLinieUVEndeHV.Y - p_ptsLinieUVEndeHV.X) / 2
 
-        m_PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X, p_y_pos, p_ptsLinieUVEndeHV.Y, p_y_pos)
+        PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X, p_y_pos, p_ptsLinieUVEndeHV.Y, p_y_pos)
 
         ' The label text is compared as a number, so a connection count of zero draws only the
         ' plain line, with no slash and no text.
         If p_beschriftungverbindung > 0 Then
             'Zwischenverbindung mit Beschriftung
-            m_PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X + l_x + p_height / 6, p_y_pos - p_height / 4, p_ptsLinieUVEndeHV.X + l_x - p_height / 6, p_y_pos + p_height / 4)
+            PrintEngine.doPrintLine(p_pen, p_ptsLinieUVEndeHV.X + l_x + p_height / 6, p_y_pos - p_height / 4, p_ptsLinieUVEndeHV.X + l_x - p_height / 6, p_y_pos + p_height / 4)
 
-            l_SizeInpText = m_PrintEngine.MeasureString(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein)
+            l_SizeInpText = PrintEngine.MeasureString(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein)
 
             ' The text starts at the midpoint and sits one height plus half a unit above the line.
             ' Its box is sized to the measured text.
-            m_PrintEngine.doPrintText(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_ptsLinieUVEndeHV.X + l_x), CInt(p_y_pos - p_height - 0.5), CInt(l_SizeInpText.Width), CInt(l_SizeInpText.Height)), PrintEngine.Alignment.NachRechts)
+            PrintEngine.doPrintText(p_beschriftungverbindung, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(p_ptsLinieUVEndeHV.X + l_x), CInt(p_y_pos - p_height - 0.5), CInt(l_SizeInpText.Width), CInt(l_SizeInpText.Height)), PrintEngine.Alignment.NachRechts)
         End If
 
     End Sub

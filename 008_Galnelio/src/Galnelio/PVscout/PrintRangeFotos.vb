@@ -259,7 +259,7 @@ Namespace Galnelio.PVscout
                         p_printingArea.Y += 5
                         ' Unlike page one, the limit here is the bottom of the engine's printing
                         ' area.
-                        If p_printingArea.Y + 60 > m_PrintEngine.PrintingArea.Bottom Then
+                        If p_printingArea.Y + 60 > PrintEngine.PrintingArea.Bottom Then
                             hatPlatz = False
                         End If
                     End If

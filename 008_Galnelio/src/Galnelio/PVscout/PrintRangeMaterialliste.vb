@@ -365,7 +365,7 @@ Public Class PrintRangeMaterialliste
         addSpaceSize = 0
         ' With PVscout20DruckDesign, the footer text moves down by 0.5 on every page except the
         ' first.
-        If PVscout20DruckDesign() = True AndAlso m_PrintEngine.getCurrentPageInRage() <> 1 Then
+        If PVscout20DruckDesign() = True AndAlso PrintEngine.getCurrentPageInRage() <> 1 Then
             addSpaceSize = 0.5
         End If
 

@@ -41,7 +41,7 @@ Namespace Galnelio.PVscout
 
                 'Aluminium
                 '##########################################################################
-                wHoeheAlu = m_printEngine.doPrintHeadlineSub(True, p_printingArea, m_printEngine.getText(Sprache.getString(48696)))
+                wHoeheAlu = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Sprache.getString(48696)))
                 ' Moves the area below the headline and shrinks its height by the same amount, so
                 ' the first line does not overprint the headline.
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAlu)
@@ -49,23 +49,23 @@ Namespace Galnelio.PVscout
                 ' Each call returns the area left below the line it printed. It must be assigned
                 ' back, or the next line lands on top of this one. Every key gets the same
                 ' localized suffix appended.
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
                                                         Sprache.getString(48930), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
                                                         Sprache.getString(49064), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
                                                         Sprache.getString(49214), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
                                                         DirectCast(DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).Material.ToString(), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
                                                         Sprache.getString(49494), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
                                                         Sprache.getString(49638), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
                                                         Sprache.getString(49780), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
                                                         Sprache.getString(49896), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
                                                         Sprache.getString(50012), wDachEbene)
 
                 Me.transformRectangleF(p_printingArea, 0, wHoeheAlu * 2)
@@ -75,28 +75,28 @@ Namespace Galnelio.PVscout
 
                 'andere Materialien
                 '##########################################################################
-                wHoeheAndere = m_printEngine.doPrintHeadlineSub(True, p_printingArea, m_printEngine.getText(Sprache.getString(50024)))
+                wHoeheAndere = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Sprache.getString(50024)))
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAndere)
 
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
                                                         Sprache.getString(48930), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
                                                         Sprache.getString(49064), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
                                                         Sprache.getString(49214), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
                                                         DirectCast(DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).Material.ToString(), wDachEbene)
                 ' Unlike the aluminium block, this value is the fixed number 0.7, formatted with a
                 ' localized format string and followed by a localized unit text.
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
                                                         (0.7).ToString(Sprache.getString(18810)) & Sprache.getString(50140), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
                                                         Sprache.getString(49638), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
                                                         Sprache.getString(49780), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
                                                         Sprache.getString(49896), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, m_printEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
                                                         Sprache.getString(50012), wDachEbene)
 
                 Me.transformRectangleF(p_printingArea, 0, wHoeheAndere * 2)
@@ -170,7 +170,7 @@ Namespace Galnelio.PVscout
 
       ' The row height comes from the key text alone, wrapped to the key cell width. The value
       ' texts are not measured.
-      Dim Textgroesse As SizeF = m_printEngine.Graphics.MeasureString(p_key, m_fontsKey, CInt(Farbfeld47260.Width))
+      Dim Textgroesse As SizeF = PrintEngine.Graphics.MeasureString(p_key, m_fontsKey, CInt(Farbfeld47260.Width))
       Höhe = Textgroesse.Height
 
       ' Cells are 0.5 taller than the text, while the returned area advances by text height plus
@@ -184,23 +184,23 @@ Namespace Galnelio.PVscout
       Farbfeld51282.Height = Höhe + 0.5F
 
       'farbige Rechtecke
-      m_printEngine.doPrintFillRectangle(New SolidBrush(Color.White), Farbfeld47260)
-      m_printEngine.doPrintFillRectangle(New SolidBrush(p_color1), Farbfeld51274)
-      m_printEngine.doPrintFillRectangle(New SolidBrush(p_color2), Farbfeld51276)
-      m_printEngine.doPrintFillRectangle(New SolidBrush(p_color3), Farbfeld51278)
-      m_printEngine.doPrintFillRectangle(New SolidBrush(p_color4), Farbfeld51280)
-      m_printEngine.doPrintFillRectangle(New SolidBrush(p_color5), Farbfeld51282)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(Color.White), Farbfeld47260)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(p_color1), Farbfeld51274)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(p_color2), Farbfeld51276)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(p_color3), Farbfeld51278)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(p_color4), Farbfeld51280)
+      PrintEngine.doPrintFillRectangle(New SolidBrush(p_color5), Farbfeld51282)
 
       'Beschriftung
       Ausrichtung = Global.Galnelio.Druck.PrintEngine.Alignment.Center
-      m_printEngine.doPrintString(p_key, m_fontsKey, Farbfeld47260, Ausrichtung)
+      PrintEngine.doPrintText(p_key, m_fontsKey, Farbfeld47260, Ausrichtung)
 
       Ausrichtung = Global.Galnelio.Druck.PrintEngine.Alignment.Center
-      m_printEngine.doPrintString(p_value1, m_fontsValue, Farbfeld51274, Ausrichtung)
-      m_printEngine.doPrintString(p_value2, m_fontsValue, Farbfeld51276, Ausrichtung)
-      m_printEngine.doPrintString(p_value3, m_fontsValue, Farbfeld51278, Ausrichtung)
-      m_printEngine.doPrintString(p_value4, m_fontsValue, Farbfeld51280, Ausrichtung)
-      m_printEngine.doPrintString(p_value5, m_fontsValue, Farbfeld51282, Ausrichtung)
+      PrintEngine.doPrintText(p_value1, m_fontsValue, Farbfeld51274, Ausrichtung)
+      PrintEngine.doPrintText(p_value2, m_fontsValue, Farbfeld51276, Ausrichtung)
+      PrintEngine.doPrintText(p_value3, m_fontsValue, Farbfeld51278, Ausrichtung)
+      PrintEngine.doPrintText(p_value4, m_fontsValue, Farbfeld51280, Ausrichtung)
+      PrintEngine.doPrintText(p_value5, m_fontsValue, Farbfeld51282, Ausrichtung)
 
       Return New RectangleF( _
             p_printingArea.Left, _

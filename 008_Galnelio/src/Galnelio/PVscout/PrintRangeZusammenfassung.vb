@@ -103,7 +103,7 @@ Namespace Galnelio.PVscout
                 ' A False result means the page is not finished. The flag stays set and True is
                 ' returned, so the engine calls print again and the same page continues on the
                 ' next sheet.
-                If Not ZusammenfassungDruckeSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, m_PrintEngine.Sprache, getLabel(tSeiten, m_PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not ZusammenfassungDruckeSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -127,7 +127,7 @@ Namespace Galnelio.PVscout
                     DirectCast(m_PrintEngine, PrintEngine).setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(0), SeitenAnzahl_ZusamenfassungSeite2)
                 End If
 
-                If Not ZusammenfassungDruckeSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, m_PrintEngine.Sprache, getLabel(tSeiten, m_PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not ZusammenfassungDruckeSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -143,7 +143,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, m_PrintEngine.Sprache, getLabel(tSeiten, m_PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not ZusammenfassungDruckeSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -155,7 +155,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, m_PrintEngine.Sprache, getLabel(tSeiten, m_PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not ZusammenfassungDruckeSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -179,7 +179,7 @@ Namespace Galnelio.PVscout
         End Function
 
         Public Overrides Sub Border(ByRef r_borderLeft_mm As Single, ByRef r_borderTop_mm As Single, ByRef r_borderRight_mm As Single, ByRef r_borderBottom_mm As Single)
-            m_PrintEngine.doGetDefaultBorder(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
+            PrintEngine.doGetDefaultBorder(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
         End Sub
 
         ''' <summary>
@@ -356,23 +356,23 @@ Namespace Galnelio.PVscout
             Dim hinweis As String
             Dim rectHinweis As RectangleF
 
-            sizeHinweis = m_PrintEngine.Graphics.MeasureString("", m_fontArial6Regular)
+            sizeHinweis = PrintEngine.Graphics.MeasureString("", m_fontArial6Regular)
             fusszeileHoehe = sizeHinweis.Height
 
             diffX = 0.4F
-            hinweis = m_PrintEngine.getLabel(tHinweisIndirektverschattung)
+            hinweis = PrintEngine.getLabel(tHinweisIndirektverschattung)
             ' diffY starts at 0.5. With LP4_1 it becomes 2.5 in Druckmodus 1 and 1.0 otherwise,
             ' since that branch replaces the value instead of adding to it. Without LP4_1,
             ' Druckmodus 1 gives 8.5 and anything else stays at 0.5.
             diffY = 0.5F
 
             If allow_ZusammenfassungLP4_1() Then
-                If m_PrintEngine.Druckmodus = 1 Then
+                If PrintEngine.Druckmodus = 1 Then
                     diffY += 2.0F
                 Else
                     diffY = 1.0F
                 End If
-            ElseIf m_PrintEngine.Druckmodus = 1 Then
+            ElseIf PrintEngine.Druckmodus = 1 Then
                 diffY += 8.0F
             End If
 
@@ -381,7 +381,7 @@ Namespace Galnelio.PVscout
             ' non-Velterex Traeger and LP4_2 to be off.
             If (m_GelaendeKategorie.IsManuell OrElse m_Windlastzone.IsManuell OrElse m_Schneelastzone.IsManuell) Or (g_projekt.StatikAktiv AndAlso (g_projekt.Gebaeudehoehe = 0D OrElse g_projekt.Gebaeudebreite = 0D)) Then
                 If g_projekt IsNot Nothing AndAlso getDach(0) IsNot Nothing AndAlso getDach(0).Traeger IsNot Nothing AndAlso Not allow_ZusammenfassungLP4_2() AndAlso Not TypeOf getDach(0).Traeger Is Global.PVscout.BaseGestellsystem.Velterex Then
-                    hinweis = hinweis & "" & m_PrintEngine.getLabel("")
+                    hinweis = hinweis & "" & PrintEngine.getLabel("")
 
                     If p_StatikDrucken Then
                         ' The literal is a Double, so the sum is converted back to Single. For
@@ -396,13 +396,13 @@ Namespace Galnelio.PVscout
 
             ' The height is measured with wrapping at the rectangle width, so a longer hint gets a
             ' taller rectangle and starts higher.
-            sizeHinweis = m_PrintEngine.Graphics.MeasureString(hinweis, m_fontArial6Regular, CInt(p_rect.Width))
+            sizeHinweis = PrintEngine.Graphics.MeasureString(hinweis, m_fontArial6Regular, CInt(p_rect.Width))
             fusszeileHoehe = sizeHinweis.Height
 
             ' The top is p_rect bottom minus text height plus diffY. Only the printed hint is
             ' moved right by diffX.
             rectHinweis = New RectangleF(p_rect.X + diffX, p_rect.Y + p_rect.Height - fusszeileHoehe + diffY, p_rect.Width, fusszeileHoehe)
-            m_PrintEngine.doPrintHinweis(hinweis, m_fontArial6Regular, rectHinweis, Galnelio.Druck.PrintEngine.Alignment.left)
+            PrintEngine.doPrintHinweis(hinweis, m_fontArial6Regular, rectHinweis, Galnelio.Druck.PrintEngine.Alignment.left)
 
             rectHinweis = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - fusszeileHoehe + diffY, p_rect.Width, p_rect.Height - fusszeileHoehe + diffY)
 
