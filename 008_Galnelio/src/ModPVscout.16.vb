@@ -47,15 +47,15 @@ Partial Public Module ModPVscout
             ' Nothing is tested first because OrElse short-circuits, so the name calls below never
             ' receive Nothing. A missing system on either side counts as a change.
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Calnovia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Calnovia Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             ' If the set of orientations possible for the current module changes, the existing
@@ -100,8 +100,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.LANNELIA AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.LANNELIA Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
@@ -111,8 +111,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.RallaTix AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.RallaTix Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
@@ -122,8 +122,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Lanvotra AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Lanvotra Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstDacheindeckung(GetDacheindeckung(GetGlobaleDachdaten()), Galnelio.Typ.Dacheindeckung.TRAPEZBLECH) AndAlso
@@ -133,8 +133,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.MiveTro AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.MiveTro Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
@@ -148,8 +148,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.IXRATEC AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.IXRATEC Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
@@ -163,8 +163,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.welvinex AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.welvinex Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
@@ -182,8 +182,8 @@ Partial Public Module ModPVscout
             ' Unlike the other families, Obrotor compares names with False as the second
             ' argument.
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), False), GetSystemName(GetGestellsystem(altsystem), False)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), False), GetVariantenName(GetGestellsystem(altsystem), False)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), False), GetSystemName(GetGestellsystem(altsystem), False), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), False), GetVariantenName(GetGestellsystem(altsystem), False), False) <> 0 Then
                 blNeuBelegung = True
             End If
             ' The Obrotor type is compared only when both systems are Trapez.
@@ -194,8 +194,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.Zenlalio AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.Zenlalio Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
@@ -209,8 +209,8 @@ Partial Public Module ModPVscout
 
         ElseIf TypeOf neusystem Is PVscout.BaseGestellsystem.elmenia AndAlso TypeOf altsystem Is PVscout.BaseGestellsystem.elmenia Then
             If GetGestellsystem(neusystem) Is Nothing OrElse GetGestellsystem(altsystem) Is Nothing OrElse
-                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True)) <> 0 OrElse
-                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True)) <> 0 Then
+                VergleicheText(GetSystemName(GetGestellsystem(neusystem), True), GetSystemName(GetGestellsystem(altsystem), True), False) <> 0 OrElse
+                VergleicheText(GetVariantenName(GetGestellsystem(neusystem), True), GetVariantenName(GetGestellsystem(altsystem), True), False) <> 0 Then
                 blNeuBelegung = True
             End If
             If IstLaengsformatMoeglich(GetGestellsystem(neusystem), GetPVModul(dachzeichnung)) <> IstLaengsformatMoeglich(GetGestellsystem(altsystem), GetPVModul(dachzeichnung)) OrElse
@@ -343,5 +343,37 @@ Partial Public Module ModPVscout
             End If
         End If
     End Sub
+
+#Region "Hilfen des Gestellsystemwechsels"
+
+    Private Function GetHauptdialog() As FrmMain
+        Return g_dlgMain
+    End Function
+
+    Private Sub ZeigeStatusmeldung(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(p_Sender, p_Meldung)
+    End Sub
+
+    Private Sub EntferneStatusmeldung(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Meldung)
+    End Sub
+
+    Private Function GetDacheindeckung(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Galnelio.Typ.Dacheindeckung
+        Return p_Dach.Dacheindeckung
+    End Function
+
+    Private Function GetDachart(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Galnelio.Typ.Dachart
+        Return p_Dach.Dachart
+    End Function
+
+    Private Function IstDacheindeckung(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Vergleich As Galnelio.Typ.Dacheindeckung) As Boolean
+        Return p_Dacheindeckung = p_Vergleich
+    End Function
+
+    Private Function IstDachart(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Vergleich As Galnelio.Typ.Dachart) As Boolean
+        Return p_Dachart = p_Vergleich
+    End Function
+
+#End Region
 
 End Module
