@@ -374,6 +374,43 @@ Partial Public Module ModPVscout
         Return p_Dachart = p_Vergleich
     End Function
 
+    ''' <summary>Das Gestellsystem (die Berechnung) eines Gestellsystems der Zeichnung.</summary>
+    Private Function GetGestellsystem(ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem) As Galnelio.Interface.Gestellsystem.IGestellsystem
+        Return p_System.IGestellsystem
+    End Function
+
+    Private Sub SetGestellsystem(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem)
+        p_Dach.Gestellsystem = p_Gestellsystem
+    End Sub
+
+    Private Function GetBaseGestellsystem(ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung) As PVscout.Dachzeichnung.BaseGestellsystem
+        Return p_Dach.BaseGestellsystem
+    End Function
+
+    Private Sub SetBaseGestellsystem(ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem)
+        p_Dach.BaseGestellsystem = p_System
+    End Sub
+
+    Private Function GetPVModul(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Galnelio.Interface.Elektrik.IPVModul
+        Return p_Dach.PVModul
+    End Function
+
+    Private Function GetRandOben(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Object
+        Return p_Dach.RandOben
+    End Function
+
+    Private Function GetRandUnten(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Object
+        Return p_Dach.RandUnten
+    End Function
+
+    Private Function GetRandLinks(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Object
+        Return p_Dach.RandLinks
+    End Function
+
+    Private Function GetRandRechts(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Object
+        Return p_Dach.RandRechts
+    End Function
+
 #End Region
 
 End Module
