@@ -35,4 +35,22 @@ Partial Public Module ModPVscout
         Return p_Standard
     End Function
 
+    ''' <summary>
+    ''' Der Text als Zahl (wie ToDec), sonst p_Standard; so liest das Programm die Werte seiner Artikel
+    ''' ("-0,3|..." der Temperaturkoeffizienten).
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function [To](ByVal p_Text As String, ByVal p_Standard As Decimal) As Decimal
+        Return ToDec(p_Text, p_Standard)
+    End Function
+
+    ''' <summary>
+    ''' Der Wert als Decimal; ein Wert, den Decimal nicht fasst (unendlich, keine Zahl, zu groß), gibt p_Standard.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function [To](ByVal p_Wert As Double, ByVal p_Standard As Decimal) As Decimal
+        If Double.IsNaN(p_Wert) OrElse Math.Abs(p_Wert) > CDbl(Decimal.MaxValue) Then Return p_Standard
+        Return CDec(p_Wert)
+    End Function
+
 End Module
