@@ -447,4 +447,18 @@ Partial Public Module ModPVscout
 
     End Function
 
+    ''' <summary>
+    ''' Eine Meldung aus ihren Teilen (Überschrift, Text, ...).
+    ''' </summary>
+    Private Function NewMessageEventArgs(ByVal ParamArray p_Teile() As String) As String
+        Return String.Join(" ", p_Teile)
+    End Function
+
+    ''' <summary>
+    ''' Meldet die Meldung im Fehlerprotokoll.
+    ''' </summary>
+    Private Sub fireEvent(ByVal p_Meldung As String)
+        Galnelio.Log.Log.Add(p_Meldung)
+    End Sub
+
 End Module
