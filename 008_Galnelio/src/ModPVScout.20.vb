@@ -107,7 +107,7 @@ Partial Public Module ModPVscout
 							If g_projekt.Dachflaechen(0) IsNot Nothing Then
 								' The question is asked only when a layout and a first roof
 								' surface exist, so a project without a layout is never asked.
-								If ModMsgBox.MsgBox(Uebersetzen("UNREADABLE_TEXT"), MsgBoxStyle.YesNo Or MsgBoxStyle.Information, Uebersetzen("UNREADABLE_TITLE")) = MsgBoxResult.Yes Then
+								If ModMsgBox.MsgBox(PVscout.Sprache.Sprache.getText("UNREADABLE_TEXT"), MsgBoxStyle.YesNo Or MsgBoxStyle.Information, PVscout.Sprache.Sprache.getText("UNREADABLE_TITLE")) = MsgBoxResult.Yes Then
 									aktualisiereAuslegung()
 								End If
 							End If

@@ -59,11 +59,11 @@ Partial Public Module ModPVscout
         Dim dlgAnsprechpartner As FrmAnsprechpartner
         ' If a synchronized customer exists and the user answers Yes, the contact is built from
         ' the customer's data with an empty second field, and no dialog is shown.
-        If g_projekt.getKunde IsNot Nothing AndAlso MsgBox(TR.GetString("Möchten Sie den synchronisierten Kunden übernehmen?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+        If g_projekt.getKunde IsNot Nothing AndAlso MsgBox(PVscout.Sprache.Sprache.getText("Möchten Sie den synchronisierten Kunden übernehmen?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             r_Ansprechpartner = New Ansprechpartner(g_projekt.getKunde.getName, String.Empty, g_projekt.getKunde.getStreet, g_projekt.getKunde.getPostalcode, g_projekt.getKunde.getLocation)
             Exit Sub
         End If
-        dlgAnsprechpartner = New FrmAnsprechpartner(g_dlgMain, TR.GetString("Ansprechpartner"), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
+        dlgAnsprechpartner = New FrmAnsprechpartner(g_dlgMain, PVscout.Sprache.Sprache.getText("Ansprechpartner"), getBenuterAnsprechpartnerDatabase(), objLanguageString, True)
         AddHandler dlgAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
         AddHandler dlgAnsprechpartner.uebernehmeAnsprechpartner, AddressOf uebernehmeBenutzerAnsprechpartner
         ' Owned by the main window while open. The handlers are removed and the dialog disposed
@@ -207,9 +207,9 @@ Partial Public Module ModPVscout
         ' The message is built from "-", the label, the last call, the question and ".".
         tmp = New String(4) {}
         tmp(0) = Chr(45)
-        tmp(1) = TR.GetString("Letzer Aufruf:")
+        tmp(1) = PVscout.Sprache.Sprache.getText("Letzer Aufruf:")
         tmp(2) = qstrLetzterAufruf.ToString
-        tmp(3) = TR.GetString("Aktuelles Aufmaß Speichern?")
+        tmp(3) = PVscout.Sprache.Sprache.getText("Aktuelles Aufmaß Speichern?")
         tmp(4) = Chr(46)
         bestaetigungsmeldung = MsgBox(String.Concat(tmp), MsgBoxStyle.Question Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel)
         ' Only Yes saves, and only Cancel sets r_resetAktion. Any other answer does neither.

@@ -81,7 +81,7 @@ Partial Public Module ModPVscout
         Dim nennleistung As Double
 
         If p_Folder Is Nothing Then
-            g_MainDialog.SetInfoMessage(Lang(299940))
+            g_MainDialog.SetInfoMessage(PVscout.Sprache.Sprache.getText(299940))
             Return
         End If
 
@@ -95,7 +95,7 @@ Partial Public Module ModPVscout
         ' Without a bill of materials, an QuavitecSharp export is not started. Any answer other than
         ' No leaves r_ResetValue untouched, and only No sets it to True.
         If (g_projekt.Stueckliste Is Nothing) AndAlso hasERPQuavitecSharp(getERPSystem()) Then
-            If g_MainDialog.MessageBox(Lang(299976), "", MessageBoxButtons.YesNo) <> DialogResult.No Then
+            If g_MainDialog.MessageBox(PVscout.Sprache.Sprache.getText(299976), "", MessageBoxButtons.YesNo) <> DialogResult.No Then
                 Exit Sub
             End If
 
@@ -256,7 +256,7 @@ Partial Public Module ModPVscout
         Dim artikelList As List(Of Artikel.Artikel)
 
         dlg.Filter = "CSV Dateien|*.csv"
-        dlg.Title = Lang(300046)
+        dlg.Title = PVscout.Sprache.Sprache.getText(300046)
         dlg.FileName = 0
         dlg.FilterIndex = 0
         dlg.RestoreDirectory = True

@@ -25,7 +25,7 @@ Partial Public Module ModPVscout
     PVObjektPositionAktivieren()
     With g_dlgMain
       .Main_Fenster.ActivePVObjektPosition = PVObjektPositionModus.Dachpunkt
-      .Main_Fenster.lblBezeichnung.Text = Uebersetzen("") & "" & CStr(roofID + 1)
+      .Main_Fenster.lblBezeichnung.Text = PVscout.Sprache.Sprache.getText("") & "" & CStr(roofID + 1)
       .Main_Fenster.PVobjektposition_x.value = position.X.ToString("")
       .Main_Fenster.PVobjektposition_y.value = position.Y.ToString("")
       .Main_Fenster.Raster_mm = .Dachzeichnung.Raster_mm

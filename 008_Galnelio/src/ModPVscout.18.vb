@@ -173,7 +173,7 @@ Partial Module ModPVscout
                 If Not IO.File.Exists(String.Join(CStr(System.IO.Path.DirectorySeparatorChar), New String() {Application.StartupPath, filepath})) Then
                     ' The prompt appears only when a connection exists. Declining it still lets
                     ' the project open.
-                    If FrmMain.CheckForInternetConnection() AndAlso MsgBox(t("Die Dachzeichnung '|' wurde im PVScout nicht gefunden. Soll der PVScout nach Updates suchen?") _
+                    If FrmMain.CheckForInternetConnection() AndAlso MsgBox(PVscout.Sprache.Sprache.getText("Die Dachzeichnung '|' wurde im PVScout nicht gefunden. Soll der PVScout nach Updates suchen?") _
                         , MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "") = MsgBoxResult.Yes Then
                         InternetUpdateStarten(g_dlgMain, False, "", False, True)
                     End If
@@ -224,17 +224,17 @@ Partial Module ModPVscout
             ' Each missing project file discards the loaded project and cancels the opening.
             If g_projekt.hatDaecherliste_ProjektInfos() AndAlso (Not IO.File.Exists(getPfadProjektdateien())) Then
                 g_projekt = New Projekt
-                MessageBox.Show(t("Die Projektdatei '|' wurde im PVScout nicht gefunden."))
+                MessageBox.Show(PVscout.Sprache.Sprache.getText("Die Projektdatei '|' wurde im PVScout nicht gefunden."))
                 Return False
             End If
             If g_projekt.hatDachzeichnungenListePrototypen() AndAlso (Not IO.File.Exists(getPfadVorlagenDach())) Then
                 g_projekt = New Projekt
-                MessageBox.Show(t("Die Datei '|' mit den Dach-Vorlagen wurde im PVScout nicht gefunden."))
+                MessageBox.Show(PVscout.Sprache.Sprache.getText("Die Datei '|' mit den Dach-Vorlagen wurde im PVScout nicht gefunden."))
                 Return False
             End If
             If g_projekt.hatVisualisierungenListe() AndAlso (Not IO.File.Exists(getPfadVisualisierung())) Then
                 g_projekt = New Projekt
-                MessageBox.Show(t("Die Datei '|' mit den Visualisierungen wurde im PVScout nicht gefunden."))
+                MessageBox.Show(PVscout.Sprache.Sprache.getText("Die Datei '|' mit den Visualisierungen wurde im PVScout nicht gefunden."))
                 Return False
             End If
 

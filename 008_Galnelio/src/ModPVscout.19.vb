@@ -53,7 +53,7 @@ Partial Module ModPVscout
         If g_projekt.BenoetigtStandortdatenbank Then
             If Not File.Exists(PfadStandortdatenbank) Then
                 g_projekt = New Projekt()
-                EreignisViewer.Write("Das Projekt wird unterbrochen, da die zur Bearbeitung benötigten Standortdateien nicht geladen werden konnten.")
+                Galnelio.Log.Log.Add("Das Projekt wird unterbrochen, da die zur Bearbeitung benötigten Standortdateien nicht geladen werden konnten.")
                 Return False
             End If
         End If
@@ -61,7 +61,7 @@ Partial Module ModPVscout
         If g_projekt.BenoetigtWetterdaten Then
             If Not File.Exists(PfadWetterdaten) Then
                 g_projekt = New Projekt()
-                EreignisViewer.Write("Die Projektdatei enthält keinen Standort und kann so nicht geöffnet werden.")
+                Galnelio.Log.Log.Add("Die Projektdatei enthält keinen Standort und kann so nicht geöffnet werden.")
                 Return False
             End If
         End If
@@ -69,7 +69,7 @@ Partial Module ModPVscout
         If g_projekt.BenoetigtModuldatenbank Then
             If Not File.Exists(PfadModuldatenbank) Then
                 g_projekt = New Projekt()
-                EreignisViewer.Write("Der zu öffnenden Datei wird kein Projekt zugeordnet. Das Laden des Projekts wird abgebrochen.")
+                Galnelio.Log.Log.Add("Der zu öffnenden Datei wird kein Projekt zugeordnet. Das Laden des Projekts wird abgebrochen.")
                 Return False
             End If
         End If
@@ -119,7 +119,7 @@ Partial Module ModPVscout
                 Try
                     Directory.CreateDirectory(startVerzeichnis)
                 Catch ex As Exception
-                    EreignisViewer.Write("")
+                    Galnelio.Log.Log.Add("")
                     g_dlgMain.Refresh()
                     Return False
                 End Try
