@@ -53,7 +53,7 @@ Partial Public Module ModPVscout
             End If
 
             'aktualisiert die Farbe der Zeichnung
-            g_FarbeinstellungenDachzeichnung.setzeFarbeinstellungen(g_SettingsApplication.ZeichnungHintergrundFarbe1, g_SettingsApplication.ZeichnungBeschriftungsFarbe2, g_SettingsApplication.ZeichnungGitterFarbe4, g_SettingsApplication.ZeichnungVerschattungsFarbe5, g_SettingsApplication.ZeichnungAuswahlFarbe6, g_SettingsApplication.ZeichnungStandardFarbe7, g_SettingsApplication.ZeichnungStandardUmrandungsFarbe8, g_SettingsApplication.ZeichnungGrauDuchsichtigefarbe9, g_SettingsApplication.ZeichnungGuenstigFarbe10)
+            g_FarbeinstellungenDachzeichnung.setzeWerteAusSettings(g_SettingsApplication.VerschattungSchattenfarbeSonnenstandSehrHoch, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandHoch, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandNormal, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandNiedrig, g_SettingsApplication.VerschattungSchattenfarbeSonnenstandSehrNiedrig, g_SettingsApplication.TexturSchraegdach, g_SettingsApplication.TexturVerwendenBeiSchraegdach, g_SettingsApplication.TexturFlachdach, g_SettingsApplication.TexturVerwendenBeiFlachdach)
 
             ' Colours and settings are applied to the running program before SaveSettings(), so the saved
             ' file matches what is in use.
