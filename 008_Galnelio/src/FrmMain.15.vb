@@ -41,19 +41,19 @@ Partial Public Class FrmMain
     Private m_FirmenEinstellungen As FirmenEinstellungen
 
     Public Sub reloadProjekverlauf(ByVal p_fileName As String)
-        Dim neuePvEntry As Projektverlauf
+        Dim neuePvEntry As Galnelio.Projektverlauf
 
         Me.leereProjektverlaufMenue()
-        Dim pv As ProjektverlaufListe = Nothing
+        Dim pv As Galnelio.ProjektverlaufListe = Nothing
 
         ' pv is filled by reference. It stays Nothing when no stored history is read, and the
         ' branch below then starts a new list holding only this project.
-        Serialisation(Of ProjektverlaufListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
-        neuePvEntry = New Projektverlauf(p_fileName, Now, My.User.Name)
+        Serialisation(Of Galnelio.ProjektverlaufListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
+        neuePvEntry = New Galnelio.Projektverlauf(p_fileName, Now, My.User.Name)
         If pv Is Nothing Then
-            pv = New ProjektverlaufListe
+            pv = New Galnelio.ProjektverlaufListe
             pv.List.Add(neuePvEntry)
-            Serialisation(Of ProjektverlaufListe).serialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
+            Serialisation(Of Galnelio.ProjektverlaufListe).serialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
         ElseIf Not pv.Contains(neuePvEntry) Then
             ' Neues Projekt an die erste Stelle
             pv.List.Insert(0, neuePvEntry)
@@ -63,7 +63,7 @@ Partial Public Class FrmMain
             If pv.List.Count > getMaxAnzahlProjektverlauf() Then
                 pv.List.RemoveAt(pv.List.Count - 1)
             End If
-            Serialisation(Of ProjektverlaufListe).serialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
+            Serialisation(Of Galnelio.ProjektverlaufListe).serialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, enumSerialisationType.binary, False)
         End If
         ' Both views reload from the stored file, so they must run after the serialize calls
         ' above. When the history is hidden, the menu stays as cleared at the start.
@@ -203,28 +203,28 @@ Partial Public Class FrmMain
     Private Sub prepareStatusBar()
         ' m_FirmenEinstellungen must be set before this runs; it is used here without a Nothing
         ' check.
-        Me.statusStripStatusStrip.BackColor = m_FirmenEinstellungen.StatusleisteDesign.BackColor
+        Me.statusStripStatusStrip.BackColor = m_FirmenEinstellungen.statusleiste.hintergrundFarbe
 
-        Me.lbl_BenutzerLogin.BackColor = m_FirmenEinstellungen.StatusleisteDesign.BackColor
-        Me.lbl_BenutzerLogin.Font = m_FirmenEinstellungen.StatusleisteDesign.Font
-        Me.lbl_BenutzerLogin.ForeColor = m_FirmenEinstellungen.StatusleisteDesign.ForeColor
+        Me.lbl_BenutzerLogin.BackColor = m_FirmenEinstellungen.statusleiste.hintergrundFarbe
+        Me.lbl_BenutzerLogin.Font = m_FirmenEinstellungen.statusleiste.schriftArt
+        Me.lbl_BenutzerLogin.ForeColor = m_FirmenEinstellungen.statusleiste.vordergrundFarbe
 
-        Me.ToolStripStatusLabel1.BackColor = m_FirmenEinstellungen.StatusleisteDesign.BackColor
-        Me.ToolStripStatusLabel1.Font = m_FirmenEinstellungen.StatusleisteDesign.Font
-        Me.ToolStripStatusLabel1.ForeColor = m_FirmenEinstellungen.StatusleisteDesign.ForeColor
+        Me.ToolStripStatusLabel1.BackColor = m_FirmenEinstellungen.statusleiste.hintergrundFarbe
+        Me.ToolStripStatusLabel1.Font = m_FirmenEinstellungen.statusleiste.schriftArt
+        Me.ToolStripStatusLabel1.ForeColor = m_FirmenEinstellungen.statusleiste.vordergrundFarbe
 
         Me.sIeMailLink.Text = getMSG(StringDecoder.GetString(118538))
         ' The handler is added on every call, so calling this twice opens the mail twice per
         ' click.
         AddHandler Me.sIeMailLink.Click, AddressOf sIeMailLink_Click
-        Me.sIeMailLink.BackColor = m_FirmenEinstellungen.StatusleisteDesign.BackColor
-        Me.sIeMailLink.Font = m_FirmenEinstellungen.StatusleisteDesign.Font
-        Me.sIeMailLink.ForeColor = m_FirmenEinstellungen.StatusleisteDesign.ForeColor
+        Me.sIeMailLink.BackColor = m_FirmenEinstellungen.statusleiste.hintergrundFarbe
+        Me.sIeMailLink.Font = m_FirmenEinstellungen.statusleiste.schriftArt
+        Me.sIeMailLink.ForeColor = m_FirmenEinstellungen.statusleiste.vordergrundFarbe
         Me.sIeMailLink.IsLink = True
 
-        Me.IsMain.BackColor = m_FirmenEinstellungen.StatusleisteDesign.BackColor
-        Me.IsMain.Font = m_FirmenEinstellungen.StatusleisteDesign.Font
-        Me.IsMain.ForeColor = m_FirmenEinstellungen.StatusleisteDesign.ForeColor
+        Me.IsMain.BackColor = m_FirmenEinstellungen.statusleiste.hintergrundFarbe
+        Me.IsMain.Font = m_FirmenEinstellungen.statusleiste.schriftArt
+        Me.IsMain.ForeColor = m_FirmenEinstellungen.statusleiste.vordergrundFarbe
     End Sub
 
     Private Sub sIeMailLink_Click(ByVal sender As Object, ByVal e As System.EventArgs)
