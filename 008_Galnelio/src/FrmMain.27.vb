@@ -95,16 +95,16 @@ Partial Public Class FrmMain
             ' The 1x1 bitmap only provides a Graphics object for measuring the text with the
             ' label's font.
             platzBisRandRechts = Graphics.FromImage(New Bitmap(1, 1))
-            textgroesse = platzBisRandRechts.MeasureString(info, ToolStripStatusLabelPVGenerator.Font)
+            textgroesse = platzBisRandRechts.MeasureString(info, sIPVGenerator.Font)
 
-            If textgroesse.Width > ToolStripStatusLabelPVGenerator.Width Then
+            If textgroesse.Width > sIPVGenerator.Width Then
                 'Nur so viele Dächer in der Statusleiste anzeigen, wie hineinpassen
                 statusleistentext = ueberschrift
                 For Each dachinfo As String In PVGenerator_Dachnamen
                     ' The marker appended after the text is included in the measurement, so there
                     ' is room for it once the loop stops.
-                    textgroesse = platzBisRandRechts.MeasureString(statusleistentext & dachinfo & ss(120150), ToolStripStatusLabelPVGenerator.Font)
-                    If Not textgroesse.Width <= ToolStripStatusLabelPVGenerator.Width Then
+                    textgroesse = platzBisRandRechts.MeasureString(statusleistentext & dachinfo & ss(120150), sIPVGenerator.Font)
+                    If Not textgroesse.Width <= sIPVGenerator.Width Then
                         ' Stops at the first entry that does not fit, so later, shorter entries
                         ' are left out too and the label keeps the list order.
                         Exit For
@@ -113,17 +113,17 @@ Partial Public Class FrmMain
                 Next
 
                 statusleistentext = statusleistentext & ss(44892)
-                ToolStripStatusLabelPVGenerator.Text = statusleistentext
+                sIPVGenerator.Text = statusleistentext
                 ' The label is shortened, but the tooltip always keeps the full list.
-                ToolStripStatusLabelPVGenerator.ToolTipText = info
+                sIPVGenerator.ToolTipText = info
             Else
-                ToolStripStatusLabelPVGenerator.Text = info
-                ToolStripStatusLabelPVGenerator.ToolTipText = info
+                sIPVGenerator.Text = info
+                sIPVGenerator.ToolTipText = info
             End If
 
         Else
             ' The tooltip is not reset here, so it keeps the text from the previous call.
-            ToolStripStatusLabelPVGenerator.Text = uebersetzen(ss(120166))
+            sIPVGenerator.Text = uebersetzen(ss(120166))
         End If
 
     End Sub
@@ -179,28 +179,28 @@ Partial Public Class FrmMain
 
         ' hideQuicktip removes the control from the panel, so the next toggle creates a new
         ' instance.
-        If Not PanelHaupt.Controls.Contains(userControlQuicktip) Then
+        If Not PanelHaupt.Controls.Contains(subNavUserQuicktip) Then
 
-            userControlQuicktip = New Galnelio.Controls.Quicktip.UserControl()
-            userControlQuicktip.Location = New Point(ToolStripHaupt.Location.X, ToolStripHaupt.Location.Y + ToolStripHaupt.Size.Height)
-            PanelHaupt.Controls.Add(userControlQuicktip)
+            subNavUserQuicktip = New Galnelio.Controls.Quicktip.UserControl()
+            subNavUserQuicktip.Location = New Point(ToolStripHaupt.Location.X, ToolStripHaupt.Location.Y + ToolStripHaupt.Size.Height)
+            PanelHaupt.Controls.Add(subNavUserQuicktip)
 
         End If
 
-        userControlQuicktip.toogle(sender, e, p_resxName, True, True)
+        subNavUserQuicktip.toogle(sender, e, p_resxName, True, True)
 
     End Sub
 
     Public Sub ToogleQuicktipWithImageAndText(sender As Object, e As EventArgs, p_resxName As String, p_resxNameAndKey As Boolean, p_uebersetzen As Boolean) Handles QuickTipEventHandlingObj.ToogleQuicktipWithImageAndText
         Try
-            If Not PanelHaupt.Controls.Contains(userControlQuicktip) Then
+            If Not PanelHaupt.Controls.Contains(subNavUserQuicktip) Then
 
-                userControlQuicktip = New Galnelio.Controls.Quicktip.UserControl()
-                PanelHaupt.Controls.Add(userControlQuicktip)
-                userControlQuicktip.Location = New Point(ToolStripHaupt.Location.X, ToolStripHaupt.Location.Y + ToolStripHaupt.Size.Height)
+                subNavUserQuicktip = New Galnelio.Controls.Quicktip.UserControl()
+                PanelHaupt.Controls.Add(subNavUserQuicktip)
+                subNavUserQuicktip.Location = New Point(ToolStripHaupt.Location.X, ToolStripHaupt.Location.Y + ToolStripHaupt.Size.Height)
 
             End If
-            userControlQuicktip.toogle(sender, e, p_resxName, p_resxNameAndKey, p_uebersetzen)
+            subNavUserQuicktip.toogle(sender, e, p_resxName, p_resxNameAndKey, p_uebersetzen)
         Catch ex As Exception
             MessageBox.Show(ex.Message & ": " & ex.GetType.FullName)
         End Try
@@ -208,17 +208,17 @@ Partial Public Class FrmMain
 
     Sub hideQuicktip(sender As Object, e As EventArgs) Handles QuickTipEventHandlingObj.HideQuicktip
 
-        If PanelHaupt.Controls.Contains(userControlQuicktip) Then
-            PanelHaupt.Controls.Remove(userControlQuicktip)
+        If PanelHaupt.Controls.Contains(subNavUserQuicktip) Then
+            PanelHaupt.Controls.Remove(subNavUserQuicktip)
         End If
-        ' userControlQuicktip must already have been created by a toggle. hideit still runs after
+        ' subNavUserQuicktip must already have been created by a toggle. hideit still runs after
         ' the control leaves the panel.
-        userControlQuicktip.hideit(sender, e)
+        subNavUserQuicktip.hideit(sender, e)
     End Sub
 
     Sub showQuicktip(sender As Object, e As EventArgs, p_resxName As String) Handles QuickTipEventHandlingObj.ShowQuicktip
         ' The control is not added to the panel here. It must have been created by a toggle first.
-        userControlQuicktip.showQuicktip(sender, e, p_resxName)
+        subNavUserQuicktip.showQuicktip(sender, e, p_resxName)
     End Sub
 
     ''' <summary>

@@ -314,6 +314,15 @@ Partial Public Class FrmMain
 
 #End Region
 
+#Region "Verborgene Texte"
+
+    ''' <summary>Verborgener Text Nummer p_Nummer; entschlüsselt wird nichts: der Text ist die Nummer.</summary>
+    Private Shared Function ss(ByVal p_Nummer As Integer) As String
+        Return p_Nummer.ToString()
+    End Function
+
+#End Region
+
 #Region "Schritte öffnen"
 
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
