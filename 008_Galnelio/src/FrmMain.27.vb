@@ -68,7 +68,7 @@ Partial Public Class FrmMain
                             ' Each entry holds the roof name only when p_Dachname is set, then the
                             ' count, a module property and a total. The total is a module value
                             ' times the count divided by 1000, e.g. 20 modules at 300 give 6.
-                            PVGenerator_Dachnamen.Add(CStr(IIf(p_Dachname, dachname & ss(1120), String.Empty) & ss(1120) & String.Format(uebersetzen(ss(119852)), modulanzahl, CallByName(pvModul, ss(119924), CallType.Get), NewLateBinding.LateGet(Nothing, GetType(Galnelio.Helper.Format), ss(29290), New Object() {CallByName(pvModul, ss(119960), CallType.Get) * modulanzahl / 1000}, Nothing, Nothing, Nothing))))
+                            PVGenerator_Dachnamen.Add(CStr(IIf(p_Dachname, dachname & ss(1120), String.Empty) & ss(1120) & String.Format(Global.PVscout.Sprache.Sprache.getText(ss(119852)), modulanzahl, CallByName(pvModul, ss(119924), CallType.Get), NewLateBinding.LateGet(Nothing, GetType(Galnelio.Helper.Format), ss(29290), New Object() {CallByName(pvModul, ss(119960), CallType.Get) * modulanzahl / 1000}, Nothing, Nothing, Nothing))))
                         End If
 
                     End If
@@ -79,7 +79,7 @@ Partial Public Class FrmMain
         If PVGenerator_Dachnamen.Count > 0 Then
 
             ' The heading depends on whether one roof or several roofs are listed.
-            ueberschrift = CStr(IIf(PVGenerator_Dachnamen.Count > 1, uebersetzen(ss(119976)), uebersetzen(ss(120058))) & ss(1120))
+            ueberschrift = CStr(IIf(PVGenerator_Dachnamen.Count > 1, Global.PVscout.Sprache.Sprache.getText(ss(119976)), Global.PVscout.Sprache.Sprache.getText(ss(120058))) & ss(1120))
             info = ueberschrift
             trenner = ss(120140)
 
@@ -123,7 +123,7 @@ Partial Public Class FrmMain
 
         Else
             ' The tooltip is not reset here, so it keeps the text from the previous call.
-            sIPVGenerator.Text = uebersetzen(ss(120166))
+            sIPVGenerator.Text = Global.PVscout.Sprache.Sprache.getText(ss(120166))
         End If
 
     End Sub
