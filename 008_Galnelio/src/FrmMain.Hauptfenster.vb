@@ -212,15 +212,20 @@ Partial Public Class FrmMain
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
-        ' UserSubNavItem sucht den Inhaltsbereich unter dem leeren Namen.
+        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: ein Eintrag der
+        ' Unternavigation sucht den Inhaltsbereich dort unter dem leeren Namen, und der
+        ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
         Me.navUserMainFrameUserContainer.Name = ""
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
 
         ' Angedockt wird vom zuletzt hinzugefügten Control an: Menü ganz oben, Statusleiste unten,
         ' der Inhaltsbereich füllt den Rest.
-        Me.Controls.Add(Me.navUserMainFrameUserContainer)
+        Me.panContentDummy = New Galnelio.Controls.Panel()
+        Me.panContentDummy.Dock = DockStyle.Fill
+        Me.panContentDummy.Controls.Add(Me.navUserMainFrameUserContainer)
+        Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
+        Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
-        Me.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.navRegisterkarten)
         Me.Controls.Add(Me.menuBarMI)
         Me.Controls.Add(Me.statusBarSI)
@@ -256,7 +261,8 @@ Partial Public Class FrmMain
 
     ''' <summary>
     ''' Bindet die Behandlungsroutinen von ModPVscout an die Events dieses Fensters, holt die
-    ''' Firmeneinstellungen und baut daraus die Navigation; füllt den Projektverlauf.
+    ''' Firmeneinstellungen und baut daraus die Navigation, legt die Masken des Inhaltsbereichs an
+    ''' und füllt den Projektverlauf.
     ''' </summary>
     Public Sub initialisieren()
         Dim einstellungen As FirmenEinstellungen = Nothing
@@ -268,6 +274,7 @@ Partial Public Class FrmMain
         If m_FirmenEinstellungen IsNot Nothing Then
             Me.buildNavigation()
         End If
+        Me.navUserMainFrameUserContainer.initUserControls()
 
         Me.LoadProjektVerlauf()
     End Sub
