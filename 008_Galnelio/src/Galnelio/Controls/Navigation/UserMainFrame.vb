@@ -481,7 +481,7 @@ Partial Public Class UserMainFrame
     End Sub
 
     ''' <summary>
-    ''' Zeigt das Inhaltscontrol p_name (Schlüssel in Elements, Name oder Typname) und blendet die
+    ''' Zeigt das Inhaltscontrol p_name (Schlüssel in Elements, Name, Typname oder Typname ohne "User", wie der Navigationsschritt "Kundendaten" für UserKundendaten) und blendet die
     ''' übrigen aus; ohne passendes Control bleibt alles, wie es ist.
     ''' </summary>
     Public Sub setAktive(ByVal p_name As String, Optional ByVal p_key As String = "")
@@ -489,7 +489,7 @@ Partial Public Class UserMainFrame
         If Me.Elements Is Nothing Then Exit Sub
         For Each eintrag As DictionaryEntry In Me.Elements
             Dim ctrl As UserControl = TryCast(eintrag.Value, UserControl)
-            If ctrl IsNot Nothing AndAlso (CStr(eintrag.Key) = p_name OrElse ctrl.Name = p_name OrElse ctrl.GetType().Name = p_name OrElse ctrl.GetType().FullName = p_name) Then
+            If ctrl IsNot Nothing AndAlso (CStr(eintrag.Key) = p_name OrElse ctrl.Name = p_name OrElse ctrl.GetType().Name = p_name OrElse ctrl.GetType().FullName = p_name OrElse ctrl.GetType().Name = "User" & p_name) Then
                 aktiv = ctrl
                 Exit For
             End If
