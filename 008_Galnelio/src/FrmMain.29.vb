@@ -165,7 +165,7 @@ Partial Public Class FrmMain
 #Region "Control Layout"
 
     Private Sub Registerkarte_MouseOver(ByVal sender As System.Object, ByVal e As System.EventArgs, ByVal p_groupName As String)
-        Dim n As Galnelio.Controls.Navigation.UserQuickNav = DirectCast(Me.QuickNavigation, Galnelio.Controls.Navigation.UserQuickNav)
+        Dim n As Galnelio.Controls.Navigation.UserQuickNav = DirectCast(Me.subNavQuickNav, Galnelio.Controls.Navigation.UserQuickNav)
         Dim a As Boolean = n.aktive
         If a Then
             n.Text = ""

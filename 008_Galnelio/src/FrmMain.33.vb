@@ -120,8 +120,8 @@ Partial Public Class FrmMain
 
     Private Sub UserDachZeichnungStrangverschlatung_eventDachmodusChanged(ByVal sender As Object, ByVal p_dachmodus As Galnelio.Dachzeichnung.enumDachModus)
         ' The menu may not exist yet, so a mode change arriving before it does is dropped.
-        If userMainFrame.menuUserStrangverschaltung IsNot Nothing Then
-            userMainFrame.menuUserStrangverschaltung.setDachmodus(p_dachmodus)
+        If Me.navUserMainFrameUserContainer.menuUserStrangverschaltung IsNot Nothing Then
+            Me.navUserMainFrameUserContainer.menuUserStrangverschaltung.setDachmodus(p_dachmodus)
         End If
     End Sub
 

@@ -131,18 +131,18 @@ Partial Public Class FrmMain
     Private Sub menuDachzeichnungAnsichtGestellsystem(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Any other kind of tab, or no tab at all, makes the view command a silent no-op. The
         ' TypeOf test also rejects Nothing, so the TryCast below cannot yield Nothing.
-        If Me.TabControlMain.SelectedTab IsNot Nothing AndAlso TypeOf Me.TabControlMain.SelectedTab Is GUI.PVGenerator.UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' The drawing receives the main form as sender and empty arguments, not the menu and
             ' its original arguments. Code in the drawing must not depend on either.
-            TryCast(Me.TabControlMain.SelectedTab, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtGestellsystem(Me, EventArgs.Empty)
+            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtGestellsystem(Me, EventArgs.Empty)
         End If
 
     End Sub
     Private Sub menuDachzeichnungAnsichtModul(ByVal sender As Object, ByVal e As System.EventArgs)
         ' As with the rack view, the module view only reaches a roof drawing that is the selected
         ' tab.
-        If Me.TabControlMain.SelectedTab IsNot Nothing AndAlso TypeOf Me.TabControlMain.SelectedTab Is GUI.PVGenerator.UserDachZeichnung Then
-            TryCast(Me.TabControlMain.SelectedTab, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtModul(Me, EventArgs.Empty)
+        If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtModul(Me, EventArgs.Empty)
         End If
 
     End Sub
