@@ -180,6 +180,13 @@ Namespace Galnelio.Druck
       m_ListPageRanges.Add(p_PrintRange)
     End Sub
 
+    Public Sub addPrintRage(ByVal p_PrintRanges() As PrintRange)
+      If p_PrintRanges Is Nothing Then Return
+      For Each range As PrintRange In p_PrintRanges
+        addPrintRage(range)
+      Next
+    End Sub
+
     Public Sub setPrintRange(ByVal p_PrintRanges() As PrintRange)
       m_ListPageRanges.Clear()
       For Each range As PrintRange In p_PrintRanges
@@ -199,9 +206,14 @@ Namespace Galnelio.Druck
       Return m_currentPageInRange = 1
     End Function
 
-    Public Function getCountPages() As Integer
-      Return m_countPages
-    End Function
+    ''' <summary>
+    ''' Anzahl aller Seiten des Auftrags (vor dem Druck gezählt).
+    ''' </summary>
+    Public ReadOnly Property TotalPages() As Integer
+      Get
+        Return m_countPages
+      End Get
+    End Property
 
     Protected Sub substractCurrentPage()
       m_currentPage = m_currentPage - 1
@@ -263,18 +275,13 @@ Namespace Galnelio.Druck
       m_currentPage = m_currentPage + 1
       m_currentPageInRange = m_currentPageInRange + 1
 
-      Dim seiteGedruckt As Boolean = range.print()
-      If seiteGedruckt AndAlso range.shouldPrintInformationOnTheLeftBottom() Then
+      ' Ob weitere Seiten folgen, meldet der Bereich über hasMorePages, nicht über print().
+      range.print()
+      If range.shouldPrintInformationOnTheLeftBottom() Then
         printInformationOnLeftBottom(Nothing, range.addInformationOnTheLeftBottom())
       End If
       m_g.ResetTransform()
 
-      ' Ein Bereich, der keine Seite mehr liefert, obwohl er Seiten meldet, wird beendet.
-      If Not seiteGedruckt Then
-        m_indexRange = m_indexRange + 1
-        m_currentPageInRange = 0
-        If m_indexRange < m_ListPageRanges.Count Then m_ListPageRanges(m_indexRange).reset()
-      End If
       sucheBereichMitSeiten()
       Return hatNochSeiten()
     End Function
@@ -623,6 +630,30 @@ Namespace Galnelio.Druck
     Public Sub doPrintPolyGon(ByVal p_brush As Brush, ByVal p_points() As PointF)
       If m_g Is Nothing OrElse p_points Is Nothing OrElse p_points.Length < 3 Then Return
       m_g.FillPolygon(p_brush, p_points)
+    End Sub
+
+    Public Sub doPrintCurve(ByVal p_pen As Pen, ByVal p_points() As PointF)
+      If m_g Is Nothing OrElse p_points Is Nothing OrElse p_points.Length < 2 Then Return
+      m_g.DrawCurve(p_pen, p_points)
+    End Sub
+
+    Public Sub DrawPath(ByVal p_pen As Pen, ByVal p_path As GraphicsPath)
+      If m_g Is Nothing OrElse p_path Is Nothing Then Return
+      m_g.DrawPath(p_pen, p_path)
+    End Sub
+
+    Public Sub FillPath(ByVal p_brush As Brush, ByVal p_path As GraphicsPath)
+      If m_g Is Nothing OrElse p_path Is Nothing Then Return
+      m_g.FillPath(p_brush, p_path)
+    End Sub
+
+    Public Sub FillRegion(ByVal p_brush As Brush, ByVal p_region As Region)
+      If m_g Is Nothing OrElse p_region Is Nothing Then Return
+      m_g.FillRegion(p_brush, p_region)
+    End Sub
+
+    Public Sub doPrintRegion(ByVal p_brush As Brush, ByVal p_region As Region)
+      FillRegion(p_brush, p_region)
     End Sub
 
     ''' <summary>
