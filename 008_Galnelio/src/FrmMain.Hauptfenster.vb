@@ -217,6 +217,9 @@ Partial Public Class FrmMain
         ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
         Me.navUserMainFrameUserContainer.Name = ""
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
+        AddHandler Me.navUserMainFrameUserContainer.SelectedIDChanged, AddressOf navRegisterkarten_SelectedIDChangedUserMainFrame
+        AddHandler Me.subNavUserSubNavHistory.doHistoryNextFromHistory, AddressOf doHistoryNext_UserSubNavHistory
+        AddHandler Me.subNavUserSubNavHistory.doHistoryPreFromHistory, AddressOf doHistoryPre_UserSubNavHistory
 
         ' Angedockt wird vom zuletzt hinzugefügten Control an: Menü ganz oben, Statusleiste unten,
         ' der Inhaltsbereich füllt den Rest.
@@ -331,6 +334,31 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "Schritte öffnen"
+
+    ''' <summary>Pfeil "vor" des Verlaufs ein- oder ausblenden.</summary>
+    Public Sub setHistoryNextEnabled(ByVal p_enabled As Boolean)
+        Me.doHistoryNext(p_enabled)
+    End Sub
+
+    ''' <summary>Pfeil "zurück" des Verlaufs ein- oder ausblenden.</summary>
+    Public Sub setHistoryPreEnabled(ByVal p_enabled As Boolean)
+        Me.doHistoryPre(p_enabled)
+    End Sub
+
+    ''' <summary>Zeigt den Schritt p_id eines Verlaufseintrags.</summary>
+    Public Sub zeigeHistorie(ByVal p_id As String, ByVal p_VonHistory As Boolean)
+        If String.IsNullOrEmpty(p_id) Then Exit Sub
+        Me.gotoID(p_id, p_VonHistory)
+    End Sub
+
+    ''' <summary>Sanduhr zeigen, solange etwas Längeres läuft.</summary>
+    Public Sub startWartecursor()
+        Me.Cursor = Cursors.WaitCursor
+    End Sub
+
+    Public Sub stopWartecursor()
+        Me.Cursor = Cursors.Default
+    End Sub
 
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
     Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)

@@ -626,6 +626,9 @@ Module ModPVscout
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
+        Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
+        AddHandler p_frmMain.DoHistoryNextFrmMain, AddressOf DoHistoryNextFrmMain
+        AddHandler p_frmMain.DoHistoryPreFrmMain, AddressOf DoHistoryPreFrmMain
     End Sub
 
     ''' <summary>
