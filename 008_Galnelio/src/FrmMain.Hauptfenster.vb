@@ -12,6 +12,20 @@ Partial Public Class FrmMain
     Friend WithEvents pnl_Dachvariante_DachbelegungStart As Galnelio.Controls.Panel
     Friend WithEvents pnl_Dachvariante_Auflastplanung As Galnelio.Controls.Panel
 
+    ''' <summary>Der Inhaltsbereich, in dem die Masken der Schritte stehen.</summary>
+    Public ReadOnly Property MainFrame As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Alle Bereiche des Fensters (zum Neuladen nach dem Öffnen eines Projekts).</summary>
+    Public ReadOnly Property Bereiche As Control.ControlCollection
+        Get
+            Return Me.Controls
+        End Get
+    End Property
+
 #Region "Hauptfenster aufbauen"
 
     ''' <summary>
