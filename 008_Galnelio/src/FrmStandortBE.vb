@@ -334,4 +334,16 @@ Partial Public Class FrmStandortBE
     End Function
 #End Region
 
+    ''' <summary>
+    ''' Die Zonenkarte über p_Owner, mit p_Titel als Überschrift. p_Text, die Beschriftung der
+    ''' angeklickten Karte in UserStandort, wird nicht angezeigt: der Fenstertext von FrmBase ist
+    ''' schreibgeschützt, die Karte zeigt ihre Zone selbst in labAktuelleZone.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As Form, ByVal p_Titel As String, ByVal p_Text As String)
+        InitializeComponent()
+        initRegisterkarte()
+        Me.Owner = p_Owner
+        Me.Title = p_Titel
+    End Sub
+
 End Class

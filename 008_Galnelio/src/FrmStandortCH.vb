@@ -82,30 +82,30 @@ Partial Public Class FrmStandortCH
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen SLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_1.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_1.ToString)
       ElseIf currentPointColor.Equals(m_SLZ2Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen SLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_2.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_2.ToString)
       ElseIf currentPointColor.Equals(m_SLZ3Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen SLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_3.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_3.ToString)
       ElseIf currentPointColor.Equals(m_SLZ4Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen SLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_4.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_4.ToString)
       ElseIf currentPointColor.Equals(m_SLZ5Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen SLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_5.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_5.ToString)
       ElseIf currentPointColor.Equals(m_SLZBackGround) Then
         Me.Cursor = Cursors.Default
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
 
       Else
         'Hier wird die Farbe ermittelt, wenn der User in der Nähe eines bekannten Farbpunktes klickt
@@ -113,17 +113,17 @@ Partial Public Class FrmStandortCH
         Select Case distance
           ' The search returns only -1 or 1 to 5, so this case is the not-found result.
           Case Is < 1
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
           Case 1
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_1.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_1.ToString)
           Case 2
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_2.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_2.ToString)
           Case 3
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_3.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_3.ToString)
           Case 4
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_4.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_4.ToString)
           Case 5
-            labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_5.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_5.ToString)
         End Select
         '-1 wenn die Farbe nicht der letzten weiße kasten ist
         If (distance <> -1) Then
@@ -263,33 +263,33 @@ Partial Public Class FrmStandortCH
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen WLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_1.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_1.ToString)
       ElseIf currentPointColor.Equals(m_WLZ2Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen WLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_2.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_2.ToString)
       ElseIf currentPointColor.Equals(m_WLZ3Color) Then
         'Cursor Ändern
         Me.Cursor = Cursors.Hand
         'Entsprechende Beschriftung der aktuellen WLZ einsetzen
-        labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_3.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_3.ToString)
       ElseIf currentPointColor.Equals(m_WLZBackGround) Then
         Me.Cursor = Cursors.Default
-        labAktuelleZone.Text = String.Format(sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
+        labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_CH_UNBEKANNT.ToString)
       Else
         'Hier wird die Farbe ermittelt, wenn der User in der Nähe eines bekannten Farbpunktes klickt
         Dim distance As Integer = sucheBekannteFarbeWindLast(bmp, e.X, e.Y)
         availCol = distance
         Select Case availCol
           Case Is < 1
-            labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_UNBEKANNT.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_UNBEKANNT.ToString)
           Case 1
-            labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_1.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_1.ToString)
           Case 2
-            labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_2.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_2.ToString)
           Case 3
-            labAktuelleZone.Text = String.Format(sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_3.ToString)
+            labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_CH_3.ToString)
         End Select
         '-1 wenn die Farbe nicht der letzten weiße kasten ist
         If (distance <> -1) Then
@@ -391,4 +391,16 @@ Partial Public Class FrmStandortCH
     Return -1
   End Function
 #End Region
+    ''' <summary>
+    ''' Die Zonenkarte über p_Owner, mit p_Titel als Überschrift. p_Text, die Beschriftung der
+    ''' angeklickten Karte in UserStandort, wird nicht angezeigt: der Fenstertext von FrmBase ist
+    ''' schreibgeschützt, die Karte zeigt ihre Zone selbst in labAktuelleZone.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As Form, ByVal p_Titel As String, ByVal p_Text As String)
+        InitializeComponent()
+        initRegisterkarte()
+        Me.Owner = p_Owner
+        Me.Title = p_Titel
+    End Sub
+
 End Class

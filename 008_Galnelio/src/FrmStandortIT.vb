@@ -66,19 +66,19 @@ Partial Public Class FrmStandortIT
                 Me.Cursor = Cursors.Hand
                 ' getText(14) must contain a {0} placeholder. It is filled with the enum name of
                 ' the zone.
-                labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_1.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_1.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_SLZ2Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_2.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_2.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_SLZ3Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_3.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_3.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_SLZBackGround) Then
                 Me.Cursor = Cursors.Default
-                labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_UNBEKANNT.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_UNBEKANNT.ToString)
                 Return
             End If
 
@@ -87,13 +87,13 @@ Partial Public Class FrmStandortIT
             Dim iReturnSLZ As Integer = sucheBekannteFarbeSchneeLast(bmp, e.X, e.Y)
             Select Case iReturnSLZ
                 Case Is < 1
-                    labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_UNBEKANNT.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_UNBEKANNT.ToString)
                 Case 1
-                    labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_1.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_1.ToString)
                 Case 2
-                    labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_2.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_2.ToString)
                 Case 3
-                    labAktuelleZone.Text = String.Format(getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_3.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Schneelastzone.SLZ_IT_3.ToString)
             End Select
             ' The search only returns -1 or 1 to 3, so -1 here means "no zone nearby".
             If iReturnSLZ = -1 Then
@@ -230,39 +230,39 @@ Partial Public Class FrmStandortIT
             If iarbkannt.Equals(m_WLZ1Color) Then
                 Me.Cursor = Cursors.Hand
                 ' The wind map uses getText(13) with the same {0} placeholder.
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_1.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_1.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ2Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_2.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_2.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ3Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_3.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_3.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ4Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_4.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_4.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ5Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_5.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_5.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ6Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_6.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_6.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ7Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_7.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_7.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZ8Color) Then
                 Me.Cursor = Cursors.Hand
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_8.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_8.ToString)
                 Return
             ElseIf iarbkannt.Equals(m_WLZBackGround) Then
                 Me.Cursor = Cursors.Default
-                labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_UNBEKANNT.ToString)
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_UNBEKANNT.ToString)
                 Return
             End If
 
@@ -270,23 +270,23 @@ Partial Public Class FrmStandortIT
             Dim iReturnwLZ As Integer = sucheBekannteFarbeWindLast(bmp, e.X, e.Y)
             Select Case iReturnwLZ
                 Case Is < 1
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_UNBEKANNT.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_UNBEKANNT.ToString)
                 Case 1
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_1.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_1.ToString)
                 Case 2
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_2.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_2.ToString)
                 Case 3
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_3.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_3.ToString)
                 Case 4
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_4.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_4.ToString)
                 Case 5
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_5.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_5.ToString)
                 Case 6
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_6.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_6.ToString)
                 Case 7
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_7.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_7.ToString)
                 Case 8
-                    labAktuelleZone.Text = String.Format(getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_8.ToString)
+                    labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_IT_8.ToString)
             End Select
             If iReturnwLZ = -1 Then
                 Me.Cursor = Cursors.Default
@@ -437,5 +437,17 @@ Partial Public Class FrmStandortIT
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' Die Zonenkarte über p_Owner, mit p_Titel als Überschrift. p_Text, die Beschriftung der
+    ''' angeklickten Karte in UserStandort, wird nicht angezeigt: der Fenstertext von FrmBase ist
+    ''' schreibgeschützt, die Karte zeigt ihre Zone selbst in labAktuelleZone.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As Form, ByVal p_Titel As String, ByVal p_Text As String)
+        InitializeComponent()
+        initRegisterkarte()
+        Me.Owner = p_Owner
+        Me.Title = p_Titel
+    End Sub
 
 End Class

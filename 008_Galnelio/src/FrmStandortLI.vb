@@ -288,4 +288,15 @@ Partial Public Class FrmStandortLI
 #End Region
 
 
+    ''' <summary>
+    ''' Die Zonenkarte über p_Owner, mit p_Titel als Überschrift. p_Text, die Beschriftung der
+    ''' angeklickten Karte in UserStandort, wird nicht angezeigt: der Fenstertext von FrmBase ist
+    ''' schreibgeschützt, die Karte zeigt ihre Zone selbst in labAktuelleZone.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As Form, ByVal p_Titel As String, ByVal p_Text As String)
+        Me.New()
+        Me.Owner = p_Owner
+        Me.Title = p_Titel
+    End Sub
+
 End Class

@@ -68,42 +68,42 @@ Partial Public Class FrmStandortFR
             col = bmp.GetPixel(e.X, e.Y)
             If col.Equals(m_SLZ1Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A1.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A1.ToString)
             ElseIf col.Equals(m_SLZ2Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B1.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B1.ToString)
             ElseIf col.Equals(m_SLZ3Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C1.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C1.ToString)
             ElseIf col.Equals(m_SLZ4Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_D.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_D.ToString)
             ElseIf col.Equals(m_SLZBackGround) Then
                 Me.Cursor = Cursors.Default
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_UNBEKANNT.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_UNBEKANNT.ToString)
             Else
                 ' Any colour that is neither a zone nor the background is resolved from pixels on
                 ' the same row.
                 verschiebung = sucheBekannteFarbeSchneeLast(bmp, e.X, e.Y)
                 Select Case verschiebung
                     Case Is < 1
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_UNBEKANNT.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_UNBEKANNT.ToString)
                     Case 1
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A1.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A1.ToString)
                     Case 2
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A2.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_A2.ToString)
                     Case 3
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B1.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B1.ToString)
                     Case 4
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B2.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_B2.ToString)
                     Case 5
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C1.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C1.ToString)
                     Case 6
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C2.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_C2.ToString)
                     Case 7
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_D.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_D.ToString)
                     Case 8
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_E.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(14), Standort.Typ.Schneelastzone.SLZ_FR_E.ToString)
                 End Select
                 ' Only -1 resets the cursor, and -1 is also the only value below 1 the search
                 ' returns.
@@ -228,32 +228,32 @@ Partial Public Class FrmStandortFR
             col = bmp.GetPixel(e.X, e.Y)
             If col.Equals(m_WLZ1Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_1.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_1.ToString)
             ElseIf col.Equals(m_WLZ2Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_2.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_2.ToString)
             ElseIf col.Equals(m_WLZ3Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_3.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_3.ToString)
             ElseIf col.Equals(m_WLZ4Color) Then
                 Me.Cursor = Cursors.Hand
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_4.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_4.ToString)
             ElseIf col.Equals(m_WLZBackGround) Then
                 Me.Cursor = Cursors.Default
-                Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_UNBEKANNT.ToString)
+                Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_UNBEKANNT.ToString)
             Else
                 verschiebung = sucheBekannteFarbeWindLast(bmp, e.X, e.Y)
                 Select Case verschiebung
                     Case Is < 1
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_UNBEKANNT.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_UNBEKANNT.ToString)
                     Case 1
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_1.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_1.ToString)
                     Case 2
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_2.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_2.ToString)
                     Case 3
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_3.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_3.ToString)
                     Case 4
-                        Me.labAktuelleZone.Text = String.Format(Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_4.ToString)
+                        Me.labAktuelleZone.Text = String.Format(Global.PVscout.Sprache.Sprache.getText(13), Standort.Typ.Windlastzone.WLZ_FR_4.ToString)
                 End Select
                 If verschiebung = -1 Then
                     Me.Cursor = Cursors.Default
@@ -369,6 +369,18 @@ Partial Public Class FrmStandortFR
         Return -1
     End Function
 #End Region
+
+    ''' <summary>
+    ''' Die Zonenkarte über p_Owner, mit p_Titel als Überschrift. p_Text, die Beschriftung der
+    ''' angeklickten Karte in UserStandort, wird nicht angezeigt: der Fenstertext von FrmBase ist
+    ''' schreibgeschützt, die Karte zeigt ihre Zone selbst in labAktuelleZone.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As Form, ByVal p_Titel As String, ByVal p_Text As String)
+        InitializeComponent()
+        initRegisterkarte()
+        Me.Owner = p_Owner
+        Me.Title = p_Titel
+    End Sub
 
 End Class
 

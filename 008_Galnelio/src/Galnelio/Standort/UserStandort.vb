@@ -9,7 +9,7 @@ Partial Public Class UserStandort
     ''' <summary>
     ''' Moves the zone combo box to the entry that matches the given wind-load zone.
     ''' </summary>
-    Public Sub FrmWindlastzone_WindlastzoneChanged(sender As Object, p_Windlastzone As Typ.Windlastzone)
+    Public Sub FrmWindlastzone_WindlastzoneChanged(sender As Object, p_Windlastzone As Galnelio.Standort.Typ.Windlastzone)
         ' While the combo box is disabled the call does nothing. The selection stays as it is, and
         ' even a zone with no case below raises no error.
         If comboWindlastzone.Enabled Then
