@@ -29,7 +29,7 @@ Partial Public Class Projekt
             Dim zeitpunktDerErfassung As Date
             ' Attributes must be taken before ReadStartElement at the next step moves the reader
             ' off the start tag. If the date is missing or Date.Parse fails under the current
-            ' culture, the value stays at Date's default. Projektdaten.Startdatum then inherits
+            ' culture, the value stays at Date's default. Projektdaten.DatumErstellung then inherits
             ' that default.
             If p_reader.HasAttributes AndAlso p_reader("Erfassung") IsNot Nothing AndAlso p_reader("Erfassung") <> "" Then
                 Try
@@ -218,8 +218,8 @@ Partial Public Class Projekt
                             Me.m_Projektdaten.readXML(p_reader)
                             ' The capture date from the Erfassung attribute is only a fallback for
                             ' a missing start date.
-                            If (Me.m_Projektdaten.Startdatum = Nothing) Then
-                                Me.m_Projektdaten.Startdatum = zeitpunktDerErfassung
+                            If (Me.m_Projektdaten.DatumErstellung = Nothing) Then
+                                Me.m_Projektdaten.DatumErstellung = zeitpunktDerErfassung
                             End If
 
                         Case "DruckAuswahl"
@@ -701,7 +701,7 @@ Partial Public Class Projekt
 
                 'geändert BUg 5381, Flachdach niemals manuelle ausrichtung
                 '20100914, entfernt
-                If Me.Version < New Version(2, 0, 1303, 10) Then
+                If Me.ProductVersion < New Version(2, 0, 1303, 10) Then
                     If DachZeichnung.Dachart <> Galnelio.Typ.Dachart.FLACHDACH Then
                         DachZeichnung.ManuelleDachausrichtung = True
                     End If
@@ -986,7 +986,7 @@ Partial Public Class Projekt
         ' Daecher is built only after all drawing migrations, so it receives the updated drawings
         ' and mounting systems.
         Me.Daecher = New DaecherListe
-        Me.Daecher.AddDachzeichnungen(m_hashDatenDachzeichnung)
+        Me.Daecher.ConvertHasTableToDaecherListe(m_hashDatenDachzeichnung)
 
         ' With no single combination but a non-empty list, the first entry of the list becomes
         ' m_kombination. This happens before the Solarmax cleanup, so that entry is covered by it

@@ -58,18 +58,18 @@ Partial Public Class Projekt
             Projektdaten = New Galnelio.Kontakt.Projektdaten
         End If
         ' Creation and change date both start at the same moment a new project is built.
-        Projektdaten.Erstellungsdatum = Now
-        Projektdaten.Aenderungsdatum = Now
-        DruckeTypDatumFuerAusdrucke = ArtenVonDatum.PRINT
+        Projektdaten.DatumErstellung = Now
+        Projektdaten.DatumAenderung = Now
+        DruckeTypDatumFuerAusdrucke = Galnelio.Typ.ArtenVonDatum.PRINT
         Preiskalkulation_Rabatt = 0D
         Preiskalkulation_Aufschlag = 0D
         Preiskalkulation_ExtraZeilen = New Generic.Dictionary(Of Integer, Generic.List(Of String))
         m_ManuellesAuslegungsveraheltnis = True
         m_BegrenzungEinspeisewirkleistungBeachten = False
         m_ManuelleModulTemperatur = True
-        ' Must come after Erstellungsdatum is set, because the number is derived from that
+        ' Must come after DatumErstellung is set, because the number is derived from that
         ' timestamp.
-        Projektdaten.Projektnummer = CStr(getMilliseconds(Projektdaten.Erstellungsdatum))
+        Projektdaten.Projektnummer = CStr(getMilliseconds(Projektdaten.DatumErstellung))
         ' Set after all the start values above, so a freshly built project counts as unchanged.
         Geaendert = False
         ' The version is fixed here and not read from the running assembly. The name comes from
@@ -80,7 +80,7 @@ Partial Public Class Projekt
         Dim ADachzeichnung As New DatenDachzeichnung
         ADachzeichnung.Bezeichnung = "Dach"
         ADachzeichnung.ID = Guid.NewGuid
-        Dachzeichnungen.Add(ADachzeichnung)
+        Daecher.Add(ADachzeichnung)
         ' The drawing is added first and then emptied, so the new project has a roof drawing with
         ' no roof areas.
         ADachzeichnung.Dachflaechen.Clear()
@@ -314,11 +314,11 @@ Partial Public Class Projekt
 
 #Region "BaseData"
 
-    Public Property Standort() As Standort
+    Public Property Standort() As Galnelio.Standort.Standort
         Get
             Return m_Standort
         End Get
-        Set(ByVal value As Standort)
+        Set(ByVal value As Galnelio.Standort.Standort)
             m_Standort = value
         End Set
     End Property
@@ -400,11 +400,11 @@ Partial Public Class Projekt
         End Set
     End Property
 
-    Public Property DruckeTypDatumFuerAusdrucke() As ArtenVonDatum
+    Public Property DruckeTypDatumFuerAusdrucke() As Galnelio.Typ.ArtenVonDatum
         Get
             Return m_DruckeTypDatumFuerAusdrucke
         End Get
-        Set(ByVal value As ArtenVonDatum)
+        Set(ByVal value As Galnelio.Typ.ArtenVonDatum)
             m_DruckeTypDatumFuerAusdrucke = value
         End Set
     End Property

@@ -181,6 +181,16 @@ Partial Public Class Projekt
             m_WirtProjekt = value
         End Set
     End Property
+    Private m_Daecher As New DaecherListe
+    ''' <summary>die Dachzeichnungen des Projekts, nach ID geordnet</summary>
+    Public Property Daecher() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+        Set(ByVal value As DaecherListe)
+            m_Daecher = value
+        End Set
+    End Property
     ''' <summary>die Wirtschaftlichkeitsdaten des Projekts (dasselbe Objekt wie WirtProjekt)</summary>
     Public Property Wirtschaftlichkeit() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         Get
@@ -274,11 +284,11 @@ Partial Public Class Projekt
             m_Erzeugunsgang_StandortID = value
         End Set
     End Property
-    Public Property Erzeugungsgang_PVModul As PVModul
+    Public Property Erzeugungsgang_PVModul As Galnelio.Artikel.PVModul
         Get
             Return m_Erzeugungsgang_PVModul
         End Get
-        Set(ByVal value As PVModul)
+        Set(ByVal value As Galnelio.Artikel.PVModul)
             m_Erzeugungsgang_PVModul = value
         End Set
     End Property
