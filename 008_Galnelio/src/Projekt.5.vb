@@ -485,6 +485,87 @@ Partial Public Class Projekt
             m_Preiskalkulation_Rabatt = value
         End Set
     End Property
+    Private m_Preiskalkulation_Aufschlag As Decimal
+    Public Property Preiskalkulation_Aufschlag() As Decimal
+        Get
+            Return m_Preiskalkulation_Aufschlag
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_Aufschlag = value
+        End Set
+    End Property
+    Private m_Preiskalkulation_ExtraZeile_Preis As Decimal
+    Public Property Preiskalkulation_ExtraZeile_Preis() As Decimal
+        Get
+            Return m_Preiskalkulation_ExtraZeile_Preis
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_ExtraZeile_Preis = value
+        End Set
+    End Property
+    Private m_Preiskalkulation_ExtraZeile_Menge As Decimal
+    Public Property Preiskalkulation_ExtraZeile_Menge() As Decimal
+        Get
+            Return m_Preiskalkulation_ExtraZeile_Menge
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_ExtraZeile_Menge = value
+        End Set
+    End Property
+    Private m_AuslegungsverhaeltnisBeachten As Boolean
+    Public Property AuslegungsverhaeltnisBeachten() As Boolean
+        Get
+            Return m_AuslegungsverhaeltnisBeachten
+        End Get
+        Set(ByVal value As Boolean)
+            m_AuslegungsverhaeltnisBeachten = value
+        End Set
+    End Property
+    Private m_Auslegungsverhaeltnis As Decimal
+    Public Property Auslegungsverhaeltnis() As Decimal
+        Get
+            Return m_Auslegungsverhaeltnis
+        End Get
+        Set(ByVal value As Decimal)
+            m_Auslegungsverhaeltnis = value
+        End Set
+    End Property
+    Private m_AuslegungsverhaeltnisAutomatisch As Boolean
+    Public Property AuslegungsverhaeltnisAutomatisch() As Boolean
+        Get
+            Return m_AuslegungsverhaeltnisAutomatisch
+        End Get
+        Set(ByVal value As Boolean)
+            m_AuslegungsverhaeltnisAutomatisch = value
+        End Set
+    End Property
+    Private m_EinspeisebegrenzungAktiv As Boolean
+    Public Property EinspeisebegrenzungAktiv() As Boolean
+        Get
+            Return m_EinspeisebegrenzungAktiv
+        End Get
+        Set(ByVal value As Boolean)
+            m_EinspeisebegrenzungAktiv = value
+        End Set
+    End Property
+    Private m_Einspeisebegrenzung_Prozent As Decimal
+    Public Property Einspeisebegrenzung_Prozent() As Decimal
+        Get
+            Return m_Einspeisebegrenzung_Prozent
+        End Get
+        Set(ByVal value As Decimal)
+            m_Einspeisebegrenzung_Prozent = value
+        End Set
+    End Property
+    Private m_Einspeisebegrenzung_kW As Decimal
+    Public Property Einspeisebegrenzung_kW() As Decimal
+        Get
+            Return m_Einspeisebegrenzung_kW
+        End Get
+        Set(ByVal value As Decimal)
+            m_Einspeisebegrenzung_kW = value
+        End Set
+    End Property
     Public Property Preiskalkulation_Summe() As Decimal
         Get
             Return m_Preiskalkulation_Summe
