@@ -14,8 +14,8 @@ Partial Public Class FrmKundendaten
             With p_Kontakt
                 Me.tbFirma.Text = p_Kontakt.m_Firma
                 Me.tbNamePerson.Text = p_Kontakt.m_Name
-                Me.tbNachname.Text = .m_Nachname
-                Me.tbVorname.Text = .m_Vorname
+                Me.tbNachname.Text = .Name
+                Me.tbVorname.Text = .VorName
                 Me.TextBoxStrasseHausnummer.Text = .m_Strasse
                 Me.mbIban.Text = .m_Iban
                 Me.tbOrtFirma.Text = .m_Ort
@@ -24,7 +24,7 @@ Partial Public Class FrmKundendaten
                 Me.mbTelefon2.Text = .m_Telefon2
                 Me.TextBoxLaenderKurzel.Text = .m_LaenderKurzel
                 Me.mbBic.Text = .m_Bic
-                Me.mbKundennummer.Text = p_Kontakt.m_Kundennummer
+                Me.mbKundennummer.Text = p_Kontakt.Kundennummer
 
                 Me.Refresh()
             End With
@@ -78,26 +78,26 @@ Partial Public Class FrmKundendaten
         If (Not Me.m_kundendatenListe Is Nothing) AndAlso (Me.m_aktuellZuEditierenderKontakt Is Nothing) Then
             ' checken ob name in der liste noch vorhanden
 
-            For Each zeile As Kontakt.Kundendaten In m_kundendatenListe
+            For Each zeile As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
                 ' A duplicate customer number alone fails the check. The name fields are then
                 ' coloured by comparing them with the matching record, and a later match
                 ' overwrites the colours set by an earlier one.
-                If String.Equals(Me.mbKundennummer.Text, zeile.m_Kundennummer) Then
+                If String.Equals(Me.mbKundennummer.Text, zeile.Kundennummer) Then
                     retWert = False
 
-                    If String.Equals(Me.tbNachname.Text, zeile.m_Nachname) Then
+                    If String.Equals(Me.tbNachname.Text, zeile.Name) Then
                         Me.tbNachname.BackColor = Color.Red
                     Else
                         Me.tbNachname.BackColor = Color.White
                     End If
 
-                    If String.Equals(Me.tbVorname.Text, zeile.m_Vorname) Then
+                    If String.Equals(Me.tbVorname.Text, zeile.VorName) Then
                         Me.tbVorname.BackColor = Color.Red
                     Else
                         Me.tbVorname.BackColor = Color.White
                     End If
 
-                    If String.Equals(Me.mbKundennummer.Text, zeile.m_Kundennummer) Then
+                    If String.Equals(Me.mbKundennummer.Text, zeile.Kundennummer) Then
                         Me.mbKundennummer.BackColor = Color.Red
                     Else
                         Me.mbKundennummer.BackColor = Color.White
@@ -118,7 +118,7 @@ Partial Public Class FrmKundendaten
     ''' <summary>
     ''' löst den namen eines neu zu benennendesn kontaktes körrekt in die liste auf
     ''' </summary>
-    Private Sub renameKundendatenWegenKopieren(ByRef p_kundendaten As Kontakt.Kundendaten, Optional ByVal p_i As Integer = -1)
+    Private Sub renameKundendatenWegenKopieren(ByRef p_kundendaten As Galnelio.Kontakt.Kundendaten, Optional ByVal p_i As Integer = -1)
         Dim txt As Object
         Dim nameVorhanden As Boolean
 
@@ -129,27 +129,27 @@ Partial Public Class FrmKundendaten
 
         ' True when the marker text is missing from either name, so a first copy or a partly
         ' marked record gets the marker prefixed to both names.
-        nameVorhanden = (p_kundendaten.m_Nachname.IndexOf(txt) = -1) OrElse (p_kundendaten.m_Vorname.IndexOf(txt) = -1)
+        nameVorhanden = (p_kundendaten.Name.IndexOf(txt) = -1) OrElse (p_kundendaten.VorName.IndexOf(txt) = -1)
 
         ' p_i = -1 means no copy index was passed, so only the prefix is added.
         If p_i = -1 OrElse nameVorhanden Then
-            p_kundendaten.m_Nachname = txt & p_kundendaten.m_Nachname
-            p_kundendaten.m_Vorname = txt & p_kundendaten.m_Vorname
+            p_kundendaten.Name = txt & p_kundendaten.Name
+            p_kundendaten.VorName = txt & p_kundendaten.VorName
         Else
             ' Replace changes every occurrence of the marker. With marker M and p_i = 2, "MName"
             ' becomes "M2Name".
-            p_kundendaten.m_Nachname = p_kundendaten.m_Nachname.Replace(txt, txt & p_i)
-            p_kundendaten.m_Vorname = p_kundendaten.m_Vorname.Replace(txt, txt & p_i)
+            p_kundendaten.Name = p_kundendaten.Name.Replace(txt, txt & p_i)
+            p_kundendaten.VorName = p_kundendaten.VorName.Replace(txt, txt & p_i)
         End If
     End Sub
 
     ''' <summary>
     ''' lädt die BenutzerKundendaten
     ''' </summary>
-    Private Function getBenutzerKundendaten() As Kontakt.Kundendaten
+    Private Function getBenutzerKundendaten() As Galnelio.Kontakt.Kundendaten
         ' The arguments are positional and must keep the constructor's order. Fields not on this
         ' form are passed as empty strings and the last one as Nothing.
-        Return New Kontakt.Kundendaten(Me.tbFirma.Text, _
+        Return New Galnelio.Kontakt.Kundendaten(Me.tbFirma.Text, _
                             Me.tbNamePerson.Text, _
                             Me.tbVorname.Text, _
                             Me.tbNachname.Text, _
@@ -190,7 +190,7 @@ Partial Public Class FrmKundendaten
 
         Me.pImportExport.Visible = False
 
-        exportliste = New List(Of Kontakt.Kundendaten)
+        exportliste = New List(Of Galnelio.Kontakt.Kundendaten)
 
         ' nur die ausgewhälten kunden exportieren
         If Not Me.lvKunden.SelectedItems Is Nothing Then
@@ -198,14 +198,14 @@ Partial Public Class FrmKundendaten
             For Each kunde As System.Windows.Forms.ListViewItem In Me.lvKunden.SelectedItems
 
                 ' m_kundendatenListe must be set once any row can be selected.
-                For Each zeile As Kontakt.Kundendaten In m_kundendatenListe
+                For Each zeile As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
 
                     ' Selected rows are matched to records by sub-items 1 and 2 (last and first
                     ' name), so each row needs at least three sub-items. Every record with the
                     ' same names is added for each selected row.
-                    If String.Equals(zeile.m_Nachname, kunde.SubItems.Item(1).Text) Then
+                    If String.Equals(zeile.Name, kunde.SubItems.Item(1).Text) Then
 
-                        If String.Equals(zeile.m_Vorname, kunde.SubItems.Item(2).Text) Then
+                        If String.Equals(zeile.VorName, kunde.SubItems.Item(2).Text) Then
 
                             exportliste.Add(zeile)
 
