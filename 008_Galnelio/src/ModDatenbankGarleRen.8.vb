@@ -27,6 +27,22 @@ Partial Friend Module ModDatenbankGarleRen
         ''' </summary>
         Public Property erweitertes_Sortiment As String
         Public Property Artikel_Nr As String
+        ' The fields of a line of the module list (get_GarleRen_Module): type, diodes, blank MPP voltage
+        ' and open-circuit voltage, currents, temperature coefficient, string wiring, diode threshold,
+        ' cells and their pitch, hidden and available.
+        Public Property ModulTyp As String
+        Public Property Anzahl_Dioden As Double
+        Public Property VmppBlanko As Double
+        Public Property Impp As Double
+        Public Property VocBlanko As String
+        Public Property Isc As Double
+        Public Property Kt As String
+        Public Property Strings_Verschaltung As String
+        Public Property Schwellenspannung_Diode As Double
+        Public Property Zellen As Galnelio.Typ.Zellen
+        Public Property ZellenTeilung_mm As Double
+        Public Property Ausgeblendet As Boolean
+        Public Property Verfuegbar As Boolean
 
     End Class
 
