@@ -108,7 +108,7 @@ Partial Friend Module ModDatenbankCalnovia
                 _hacken.SchraubenDurchmesser_mm = CDec(_zeilenSplit(45))
                 _hacken.SchraubenLaenge_mm = CDec(_zeilenSplit(46))
 
-                Console.WriteLine(_hacken.Beschreibung)
+                Console.WriteLine(_hacken.Beschreibung1)
                 _liste.Add(_hacken)
             End If
         Next

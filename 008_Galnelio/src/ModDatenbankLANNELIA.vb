@@ -1011,7 +1011,7 @@ Module ModDatenbankLANNELIA
     ''' the data file holds the ranges built in erzeugeKlemmen, 34 mm and 35 mm both find end clamp
     ''' 400215 (33 to 35). 32.5 mm lies between 32 and 33 and finds no end clamp.
     ''' </summary>
-    Public Function getDatabaseKlemmeLANNELIA(ByVal p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As Artikel.Klemme
+    Public Function getDatabaseKlemmeLANNELIA(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As Artikel.Klemme
         Dim tmp_Klemmen As New List(Of Artikel.Klemme)
         tmp_Klemmen = getDatabaseKlemmenLANNELIA()
 

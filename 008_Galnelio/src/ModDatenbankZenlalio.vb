@@ -991,7 +991,7 @@ Friend Module ModDatenbankZenlalio
 
             If Not String.IsNullOrEmpty(erzeugeString) Then
 
-                Dim readString As New IO.StringReader(erzeugeString)
+                Dim readString As New System.IO.StringReader(erzeugeString)
 
                 ' Überschrift rauslesen
                 Dim lString As String = readString.ReadLine

@@ -484,7 +484,7 @@ Module modDatenbankObrotor
     ''' <summary>
     ''' Returns Nothing when no clamp fits.
     ''' </summary>
-    Public Function getDatabaseKlemmeObrotor(ByVal p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As Obrotor.Artikel.Klemme
+    Public Function getDatabaseKlemmeObrotor(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As Obrotor.Artikel.Klemme
         Dim listeDerPassendenKlemmen As New List(Of Obrotor.Artikel.Klemme)
         listeDerPassendenKlemmen = getDatabaseKlemmenObrotor()
 

@@ -29,7 +29,7 @@ Partial Public Class Schienentyp
     Public Const c_Typ_Alusol As String = "Alusol"
 
     Private m_StatikWerteTabelle As Galnelio.Statik.StatikWerteTabelle
-    Private m_Arten As List(Of welvinex.Typ.Profilart)
+    Private m_Arten As List(Of Galnelio.Typ.Profilart)
     Private m_Name As Galnelio.Interface.Artikel.IArtikelText
     Private m_Kabelkanal As Boolean
     Private m_Bezeichnung As String
@@ -50,11 +50,11 @@ Partial Public Class Schienentyp
             m_StatikWerteTabelle = value
         End Set
     End Property
-    Public Property Arten() As List(Of welvinex.Typ.Profilart)
+    Public Property Arten() As List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(ByVal value As List(Of welvinex.Typ.Profilart))
+        Set(ByVal value As List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
@@ -92,7 +92,7 @@ Partial Public Class Schienentyp
     End Property
 
     Public Sub New(ByVal p_Spannweitentabelle As Galnelio.Statik.StatikWerteTabelle, _
-                   ByVal p_Arten As List(Of welvinex.Typ.Profilart), _
+                   ByVal p_Arten As List(Of Galnelio.Typ.Profilart), _
                    ByVal p_Name As Galnelio.Interface.Artikel.IArtikelText, _
                    ByVal p_Kabelkanal As Boolean, _
                    ByVal p_Bezeichnung As String, _
@@ -116,17 +116,17 @@ Partial Public Class Schienentyp
                 m_StatikWerteTabelle = New Galnelio.Statik.StatikWerteTabelle
                 m_StatikWerteTabelle.ReadXml(reader)
             Case c_XML_ELEMENT_LISTE_ARTEN
-                m_Arten = New List(Of welvinex.Typ.Profilart)
+                m_Arten = New List(Of Galnelio.Typ.Profilart)
                 ' The first Read moves from the Arten start tag into its content and the second
                 ' steps past the node found there. The loop then stops at the Arten end tag.
                 reader.Read()
                 reader.Read()
                 While reader.NodeType <> System.Xml.XmlNodeType.EndElement
                     If reader.LocalName = c_XML_ELEMENT_ART Then
-                        Dim Type As welvinex.Typ.Profilart
+                        Dim Type As Galnelio.Typ.Profilart
                         ' Values are written as integers, and Enum.Parse also accepts numeric
                         ' strings, so "2" is read back as the member with value 2.
-                        Type = CType(System.Enum.Parse(GetType(welvinex.Typ.Profilart), reader.ReadElementString), welvinex.Typ.Profilart)
+                        Type = CType(System.Enum.Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString), Galnelio.Typ.Profilart)
                         Arten.Add(Type)
                     ElseIf reader.LocalName.Equals(String.Empty) Then
                         ' Whitespace and text nodes have an empty LocalName and are skipped here.
