@@ -199,7 +199,7 @@ Module ModDatenbankMiveTro
     ''' Returns the rail through the ITraegerprofil interface, or Nothing when the article number is
     ''' not found.
     ''' </summary>
-    Public Function getSchieneMiveTroAusDB(p_Artikelnummer) As WelroNo.Interfaces.ITraegerprofil
+    Public Function getSchieneMiveTroAusDB(p_Artikelnummer) As PVscout.Interfaces.ITraegerprofil
         Return getDatabaseSchieneMiveTro(p_Artikelnummer)
     End Function
 
@@ -338,9 +338,9 @@ Module ModDatenbankMiveTro
                     Case "Schiefer"
                         Haken.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.SCHIEFER)
                     Case "Tegalit"
-                        Haken.GeeigneteDacheindeckungstypen.Add(WelroNo.Typ.Dacheindeckung.TEGALIT)
+                        Haken.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.TEGALIT)
                     Case "Bitumen"
-                        Haken.GeeigneteDacheindeckungstypen.Add(WelroNo.Typ.Dacheindeckung.BITUMEN)
+                        Haken.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.BITUMEN)
                 End Select
             Next
 
@@ -507,7 +507,7 @@ Module ModDatenbankMiveTro
         Return Nothing
     End Function
 
-    Public Function getDatabaseKlemmeMiveTro(ByVal p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As MiveTro.Artikel.Klemme
+    Public Function getDatabaseKlemmeMiveTro(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As MiveTro.Artikel.Klemme
         Dim database As List(Of MiveTro.Artikel.Klemme)
         If Database_MiveTroKlemmen Is Nothing Then
             database = New List(Of MiveTro.Artikel.Klemme)

@@ -44,7 +44,7 @@ Partial Module ModDatenbankCalnovia
       ' Only the first match is returned, so later entries with the same article number are never
       ' found. The TypeOf test rejects only a Nothing entry, because derived article types also
       ' pass it.
-      If Not Artikelnummer(_a) = p_Artikelnummer Then Continue For
+      If Not _a.Artikelnummer = p_Artikelnummer Then Continue For
       If Not TypeOf (_a) Is Calnovia.Artikel.Artikel Then Continue For
       Return _a
     Next
@@ -83,7 +83,7 @@ Partial Module ModDatenbankCalnovia
     ' returned.
     For Each item In getDatabaseArtikelCalnovia()
 
-      If artnum = Artikelnummer(item) Then
+      If artnum = item.Artikelnummer Then
         _a = item
         Exit For
       End If
@@ -111,7 +111,7 @@ Partial Module ModDatenbankCalnovia
 
     For Each _a In _DK_List
       ' This has no type test, so any list entry with a matching number is returned.
-      If Not Artikelnummer(_a) = p_ArtikelNummer Then Continue For
+      If Not _a.Artikelnummer = p_ArtikelNummer Then Continue For
       Return _a
     Next
     Return Nothing
@@ -159,7 +159,7 @@ Partial Module ModDatenbankCalnovia
 
     ' The first matching screw wins. If there is none, Nothing is returned.
     For Each _a In getDatabaseSchraubenCalnovia()
-      If Not Artikelnummer(_a) = p_ArtNum Then Continue For
+      If Not _a.Artikelnummer = p_ArtNum Then Continue For
       Return _a
     Next
 
@@ -183,7 +183,7 @@ Partial Module ModDatenbankCalnovia
 
     ' The first matching rail is returned. If there is none, Nothing is returned.
     For Each _a In getDatabaseSchieneCalnovia()
-      If Not Artikelnummer(_a) = p_artNum Then Continue For
+      If Not _a.Artikelnummer = p_artNum Then Continue For
       If Not TypeOf (_a) Is Calnovia.Artikel.Schiene Then Continue For
       Return _a
     Next
@@ -289,7 +289,7 @@ Partial Module ModDatenbankCalnovia
 
     For Each _s In getDatabase_CalnoviaSchienentyp()
       ' Types are matched by SchienentypName, and the first match is returned.
-      If Not SchienentypName(_s) = p_Bezeichnung Then Continue For
+      If Not _s.Bezeichnung = p_Bezeichnung Then Continue For
       _st = _s
       Exit For
     Next
@@ -323,7 +323,7 @@ Partial Module ModDatenbankCalnovia
     ' The first support with a matching article number is returned. If there is none, Nothing is
     ' returned.
     For Each _a In getDatabaseStuetzenCalnovia()
-      If Not p_ArtikelNummer = Artikelnummer(_a) Then Continue For
+      If Not p_ArtikelNummer = _a.Artikelnummer Then Continue For
       Return _a
     Next
 
@@ -353,7 +353,7 @@ Partial Module ModDatenbankCalnovia
     ' The first roof hook with a matching article number is returned. If there is none, Nothing is
     ' returned.
     For Each _a In getDatabaseHakenCalnovia()
-      If Not Artikelnummer(_a) = p_Artikelnummer Then Continue For
+      If Not _a.Artikelnummer = p_Artikelnummer Then Continue For
       Return _a
     Next
     Return Nothing

@@ -22,7 +22,7 @@ Namespace Galnelio.Datentypen
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal p_de_DE As String, ByVal p_en_GB As String, ByVal p_es_ES As String, ByVal p_fr_FR As String, ByVal p_it_IT As String, Optional ByVal p_pl_PL As String = "")
+        Public Sub New(ByVal p_de_DE As String, Optional ByVal p_en_GB As String = "", Optional ByVal p_es_ES As String = "", Optional ByVal p_fr_FR As String = "", Optional ByVal p_it_IT As String = "", Optional ByVal p_pl_PL As String = "")
             Beschreibung_de_DE = p_de_DE
             Beschreibung_en_GB = p_en_GB
             Beschreibung_es_ES = p_es_ES
