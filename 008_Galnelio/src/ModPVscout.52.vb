@@ -34,7 +34,7 @@ Partial Public Module ModPVscout
 
         ' p_func is called late-bound with a freshly built bill of materials, so the view is
         ' refreshed even when nothing was added.
-        p_func(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
+        p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
         statusmessage = StatusMonitor.pruefeMessage(StatusMonitor.Message.HINWEISE_STUECKLISTE)
         statusobje = New StatusMonitor.Objekt(statusmessage, StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS)
@@ -121,7 +121,7 @@ Partial Public Module ModPVscout
         ' one.
         g_projekt.Stückliste = Nothing
 
-        p_func(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
+        p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
         StatusMonitor.SchreibeHinweis(GlobaleFunktionen.callstack(), getHinweisText(98))
     End Sub

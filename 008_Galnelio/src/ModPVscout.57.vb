@@ -84,7 +84,7 @@ Partial Public Module ModPVscout
             End If
             ' This is a late-bound call on an Object. It receives only the calculation, not the
             ' whole project.
-            Call p_func(g_projekt.getWirtschaftlichkeit)
+            Call p_func.Invoke(g_projekt.getWirtschaftlichkeit)
         End If
 
     End Sub
@@ -110,7 +110,7 @@ Partial Public Module ModPVscout
         If g_projekt Is Nothing Then
             Exit Sub
         End If
-        Call func(g_projekt.getProjektAllgemein, g_projekt.getProject)
+        Call func.Invoke(g_projekt.getProjektAllgemein, g_projekt.getProject)
     End Sub
 
 

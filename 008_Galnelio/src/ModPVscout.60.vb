@@ -270,7 +270,7 @@ Partial Module ModPVscout
         End If
 
         'Anschlussplan übergeben
-        Call func(g_projekt.ACAnschlussPlan)
+        Call func.Invoke(g_projekt.ACAnschlussPlan)
 
     End Sub
 

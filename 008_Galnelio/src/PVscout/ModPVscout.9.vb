@@ -85,14 +85,14 @@ Partial Public Module ModPVscout
                 If BOM Is Nothing Then
                     ' func is an Object and is called late-bound. It is called with no argument
                     ' whenever no text can be shown, and with the text otherwise.
-                    func()
+                    func.Invoke()
                     Exit Sub
                 End If
 
-                func(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
+                func.Invoke(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
 
             Else
-                func()
+                func.Invoke()
 
             End If
         Catch ex As Exception
@@ -120,15 +120,15 @@ Partial Public Module ModPVscout
 
                 ' keine Stückliste -> Daten invalid, keinen Text anzeigen
                 If BOM Is Nothing Then
-                    func()
+                    func.Invoke()
                     Exit Sub
                 End If
 
                 ' The same formatting as the automatic list keeps both views consistent.
-                func(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
+                func.Invoke(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
 
             Else
-                func()
+                func.Invoke()
 
             End If
         Catch ex As Exception
@@ -260,8 +260,8 @@ Partial Public Module ModPVscout
     ''' <summary>
     ''' Die Funktion gibt nur dann einen gültigen Wechselrichter zurück, wenn es auch ein Wechselrichter ist.
     ''' </summary>
-    Public Function ConvertArtikelToWechselrichter(p_Artikel As Galnelio.Artikel.Artikel) As Wechselrichter
-        Return TryCast(p_Artikel, Wechselrichter)
+    Public Function ConvertArtikelToWechselrichter(p_Artikel As Galnelio.Artikel.Artikel) As PVscout.Artikel.Wechselrichter
+        Return TryCast(p_Artikel, PVscout.Artikel.Wechselrichter)
     End Function
 
     Private Function ConvertAkkuToArtikel(p_Profil) As Galnelio.Artikel.Artikel
