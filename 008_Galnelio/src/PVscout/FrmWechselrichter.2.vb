@@ -1,4 +1,3 @@
-Namespace PVscout
 Partial Public Class FrmWechselrichter
     Inherits FrmDatabase
 
@@ -204,4 +203,3 @@ Partial Public Class FrmWechselrichter
         End If
     End Sub
 End Class
-End Namespace

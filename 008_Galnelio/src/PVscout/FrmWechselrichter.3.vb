@@ -1,6 +1,5 @@
-Namespace PVscout
 Partial Public Class FrmWechselrichter
-    Inherits PVScout.FrmDatabase
+    Inherits FrmDatabase
 
     ''' <summary>
     ''' Returns Nothing unless the name is filled and nominal AC power, input voltage min and max,
@@ -199,4 +198,3 @@ Partial Public Class FrmWechselrichter
     End Function
 
 End Class
-End Namespace

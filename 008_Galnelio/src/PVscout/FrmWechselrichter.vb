@@ -4,11 +4,8 @@ Imports velterex.dto
 Imports Galnelio.Helper.XML
 
 
-Namespace PVscout
 Partial Public Class FrmWechselrichter
-    Inherits Galnelio.Forms.FrmDatabase
-
-    Dim m_WrListBenutzer As List(Of PVscout.Artikel.Wechselrichter)
+    Inherits FrmDatabase
 
     Private Sub buImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buImport.Click
         Dim dialog As New OpenFileDialog
@@ -178,12 +175,4 @@ neueErstellung:
         Me.InstanzEditierenderWechselrichterNeuAufstartung()
 
     End Sub
-
-    Private m_aktuelzuEditierendesWR As Artikel.Wechselrichter
-    Private m_toString As FrmMain.delegateLanguageString
-
-    Public Event schreibeWRInBenutzerDatenbank As schreibeWRInBenutzerDatenbankEventHandler
-
-    Public Event schreibeWRListeInBenutzerDatenbank As schreibeWRListeInBenutzerDatenbankEventHandler
 End Class
-End Namespace
