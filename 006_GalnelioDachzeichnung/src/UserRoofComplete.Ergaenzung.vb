@@ -46,8 +46,12 @@ Partial Public Class UserRoofComplete
 
 
 
-    Public Function CalculateBucketSize(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
+    ''' <summary>
+    ''' Groesse des Hintergrundbildes beim weiten Rollen: das kleinste Vielfache der sichtbaren
+    ''' Groesse, das den Wert aufnimmt (Wert 650 bei 200 sichtbar ergibt 800).
+    ''' </summary>
+    Public Function CalculateBucketSize(ByVal p_Wert As Integer, ByVal p_Sichtbar As Integer) As Integer
+        Return CInt(Math.Ceiling(p_Wert / p_Sichtbar)) * p_Sichtbar
     End Function
 
 
@@ -71,15 +75,23 @@ Partial Public Class UserRoofComplete
         End Set
     End Property
 
-    Public Property Dachform As Object
-
     Public Property Dachinformation As Data.Dachzeichnung
+
+    ''' <summary>Meldet dem Programm, ob die Ausrichtung des Daches angezeigt werden soll.</summary>
+    Public Sub AusrichtungAnzeigen(ByVal p_Anzeigen As Boolean)
+        RaiseEvent roofAusrichtungAnzeigen(Me, EventArgs.Empty, p_Anzeigen)
+    End Sub
 
     Public Property DachkonstruktionAnzeigen As Boolean
 
     Public Property DachkonstruktionsTyp As Object
 
-    Public Property Dachneigung As Single
+    ''' <summary>Die Dachneigung (Grad) aus den Daten der Zeichnung.</summary>
+    Public ReadOnly Property Dachneigung As Single
+        Get
+            Return Me.DatenZeichnung.DachNeigung_grad
+        End Get
+    End Property
 
     Public Sub Dachsicht_CalculateValues()
     End Sub
@@ -89,9 +101,12 @@ Partial Public Class UserRoofComplete
     Public Property Drehwinkel As Single
 
 
-    Public Property Fusspunkt As Object
-
-    Public Property Gebaeudehoehe As Single
+    ''' <summary>Die Gebaeudehoehe (mm) aus den Daten der Zeichnung.</summary>
+    Public ReadOnly Property Gebaeudehoehe As Single
+        Get
+            Return Me.DatenZeichnung.Gebaeudehoehe
+        End Get
+    End Property
 
     Public Property GeneratorMontageGestell As Object
 
@@ -137,8 +152,6 @@ Partial Public Class UserRoofComplete
     
 
 
-    Public Property ModulMontage As Object
-
     Public Property ModulsBrush As Brush
 
     Public Property Montage As Object
@@ -173,8 +186,6 @@ Partial Public Class UserRoofComplete
 
     Public Property RoofAngle As Object
 
-    Public Property RoofBrush As Brush
-
     Public Property ScaleFaktorUnterdachAussparung As Single
 
     Public Property SchattenIndex As Integer
@@ -205,13 +216,28 @@ Partial Public Class UserRoofComplete
     Public Property StiftDicke As Object
 
 
-    Public Property SumWaste_mm As Single
-
-    Public Property SumWidth_mm As Single
 
 
+    ''' <summary>Zustand der Verschattungsanzeige des Daches.</summary>
+    Public Class VerschattungsAnzeige
+        Private ReadOnly m_Dach As UserRoofComplete
+        Public Sub New(ByVal p_Dach As UserRoofComplete)
+            m_Dach = p_Dach
+        End Sub
+        ''' <summary>True, solange die Zeichenflaeche Schatten zeigt.</summary>
+        Public ReadOnly Property Aktiv As Boolean
+            Get
+                Dim schatten As List(Of Data.Shadow) = m_Dach.RoofElemente1.getSchatten()
+                Return schatten IsNot Nothing AndAlso schatten.Count > 0
+            End Get
+        End Property
+    End Class
 
-    Public Property Verschattung As Object
+    Public ReadOnly Property Verschattung As VerschattungsAnzeige
+        Get
+            Return New VerschattungsAnzeige(Me)
+        End Get
+    End Property
 
     Public Property Verschiebung As PointF
 
@@ -256,7 +282,12 @@ Partial Public Class UserRoofComplete
         Return Nothing
     End Function
 
-    Public Property getBrushEckbereich As Brush
+    ''' <summary>Pinsel der Eckbereiche der Windlastzonen (Farbeinstellung BelastungszoneEcke).</summary>
+    Public ReadOnly Property getBrushEckbereich As Brush
+        Get
+            Return New SolidBrush(If(Me.farbEinstellung, New Farbeinstellungen()).BelastungszoneEcke)
+        End Get
+    End Property
 
 
 
@@ -265,7 +296,12 @@ Partial Public Class UserRoofComplete
         Return Me.getBrushRafterPoint(CBool(p_Active), False)
     End Function
 
-    Public Property getBrushRandbereich As Brush
+    ''' <summary>Pinsel der Randbereiche der Windlastzonen (Farbeinstellung BelastungszoneLaengs).</summary>
+    Public ReadOnly Property getBrushRandbereich As Brush
+        Get
+            Return New SolidBrush(If(Me.farbEinstellung, New Farbeinstellungen()).BelastungszoneLaengs)
+        End Get
+    End Property
 
 
 
@@ -302,8 +338,6 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
-    Public Property getroofarea As Object
-
     Public Property hasPfettendach As Boolean
 
     Public Property hatDkSeitenansicht As Boolean
@@ -326,16 +360,10 @@ Partial Public Class UserRoofComplete
 
     Public Property kwpDcMaxNeu As Object
 
-    Public Property mounting As Object
-
     Public Property moveInTilesBool As Boolean
 
     Public Property plainAzimuth As Object
 
-    Public Property relationToInner As Object
-
-
-    Public Property roofCovering As Object
 
     Public Property roofPerspektive As Object
 
@@ -353,8 +381,6 @@ Partial Public Class UserRoofComplete
     Public Property tempDach As Data.Dachzeichnung
 
     Public Property userOffset_upperLeft_IN_PIXEL As PointF
-
-    Public Property verz_x As Object
 
     Public Property zoomStandart As Single
 

@@ -7,6 +7,7 @@ Imports Galnelio.CAD.Transformations
 Imports Galnelio.CAD
 Imports PVscout.Artikel
 Imports Galnelio.Dachzeichnung
+Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeAuslegung
     Inherits Galnelio.PVscout.PrintRange
@@ -18,109 +19,89 @@ Partial Public Class PrintRangeAuslegung
     ''' Variable für die Anzahl der Verschaltungsblöcke pro Seite Logik
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_SeiteKabelStreckenVorgabe As Boolean
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuelleSeiteWegenDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuellerIndexDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verschaltungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_wieVieleSeiteWegenDerVerschaltung As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verkabelungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_aktuelleSeiteWegenDenKabelStrecken As Integer
 
     ''' <summary>
     ''' Variable für unsere aktuellen Verkabelungsseite
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_wieVieleSeiteWegenDenKabelStrecken As Integer
 
 
     ''' <summary>
     ''' Alle Verschaltungen, wobei Verschaltungen mit gleichem Aufbau nur einmal vorkommen
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_arrVerschaltungen As List(Of Galnelio.Auslegung.Verschaltung)
 
     ''' <summary>
     ''' Anzahl der einzelnen Verschaltungen, wie oft kommt eine Verschaltung im Projekt vor
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_arrVerschaltungenWieOft As List(Of Integer)
 
     ''' <summary>
     ''' Höhe des Schaltbildes
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_AuslegungSchaltbildHeight As Single
 
     ''' <summary>
     ''' Breite des Schaltbildes, der Platz den die Verschaltung/ Verkabelung um den Modulstring herum benötigen
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_AuslegungSchaltbildWidth As Single
 
     ''' <summary>
     ''' der Prozentuale Anteil vom gesamten Schaltbild der für die Striche reserviert ist, anders ausgedrückt, um wieviel Prozent (von 100 Prozent) muss die Schaltbildhöhe reduziert werden damit die Verkablung dazupasst.
     ''' </summary>
-    Private m_verkabelungProzentGesamteSchaltBildHoeheZuKabelStrichHoehe As Integer
 
     ''' <summary>
     ''' die Höhe eines Kabelstrich in (mm)
     ''' </summary>
-    Private m_verkabelungStrichHoehe As Single
 
 
     ''' <summary>
     ''' welche X-Koordinate hat sich als Maximum indiziert
     ''' </summary>
-    Private m_real_maxX As Single
     ''' <summary>
     ''' Subtracted together with m_randRechts from m_real_maxX to give the diagram width.
     ''' </summary>
-    Private m_randLinks As Single
-    Private m_randRechts As Single
 
     ''' <summary>
     ''' in welcher Reihenfolge die Verschaltungen auf der jeweiligen Seite gedruckt werden
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_verkabelungVerschaltungIDAufSeiteIndex() As Integer
 
 
     ''' <summary>
     ''' wieviele Verkabelungen (Kabelstränge) sind auf einer Seite zu drucken
     ''' </summary>
-    Private m_verkabelungAnzahlVonKabelstreckenAufEinerSeite As Integer
     ''' <summary>
     ''' Set back to 0 on every init_Verkabelung.
     ''' </summary>
-    Private m_verkabelungStrangZahler As Integer
     ''' <summary>
     ''' Scratch list for the duplicate check. It is emptied after each strand and at the end of
     ''' init_Verkabelung.
     ''' </summary>
-    Private m_verkabelungKabelstreckenListePrinting As List(Of KabelStrecke)
 
     ''' <summary>
     ''' Font used for the footer text and the hint text.
     ''' </summary>
-    Private m_FontFusszeileDachhaken As System.Drawing.Font
 
 #End Region
 
@@ -285,10 +266,10 @@ Partial Public Class PrintRangeAuslegung
         '-----
         ' die ist unsere Basis und die kann irgendwie verlängert aber nicht verkürzt werden.
         '-----
-        groesseDerFusszeile = Engine.Graphics.MeasureString("", m_FontFusszeileDachhaken)
+        groesseDerFusszeile = PrintEngine.Graphics.MeasureString("", m_FontFusszeileDachhaken)
         fusszeilenTextHeight = groesseDerFusszeile.Height
 
-        fusszeilenText = Engine.getText("")
+        fusszeilenText = PrintEngine.getText("")
 
         '-----
         ' Hinweistext einfügen
@@ -306,22 +287,22 @@ Partial Public Class PrintRangeAuslegung
         ' measured height of 20, the rectangle ends at bottom+15 in the first case and at
         ' bottom-10 in the second.
         If p_InfoBlock Then
-            groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 15
-            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         Else
-            groesseDerFusszeile = Engine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(fusszeilenText, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             fusszeilenTextHeight = groesseDerFusszeile.Height + 5
-            Engine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(fusszeilenText, m_FontFusszeileDachhaken, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight * 2 + versatzWegenRahmen, p_rect.Width, fusszeilenTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         ' Stays 0 unless a hint is drawn.
         hinweisTextHeight = 0
 
         If Not String.IsNullOrEmpty(hinweistext) Then
-            groesseDerFusszeile = Engine.Graphics.MeasureString(hinweistext, m_FontFusszeileDachhaken, CInt(p_rect.Width))
+            groesseDerFusszeile = PrintEngine.Graphics.MeasureString(hinweistext, m_FontFusszeileDachhaken, CInt(p_rect.Width))
             hinweisTextHeight = groesseDerFusszeile.Height + 5
-            Engine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
+            PrintEngine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
         Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - fusszeilenTextHeight, p_rect.Width, p_rect.Height - fusszeilenTextHeight - hinweisTextHeight)
@@ -407,9 +388,9 @@ Partial Public Class PrintRangeAuslegung
         ' der Grafik Block
         '-----
         If p_verschaltungWieOft > 1 Then
-            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
+            infoBlockDrawHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("") & "" & CStr(p_VerschaltungsID + 1) & "" & CStr(p_verschaltungWieOft) & "")
         Else
-            infoBlockDrawHeight = Engine.doPrintHeadlineSub(True, p_printingArea, Engine.getText("") & "" & CStr(p_VerschaltungsID + 1))
+            infoBlockDrawHeight = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText("") & "" & CStr(p_VerschaltungsID + 1))
         End If
 
         p_printingArea = transformRectangleF(p_printingArea, 0, infoBlockDrawHeight)
@@ -419,9 +400,9 @@ Partial Public Class PrintRangeAuslegung
             '-----
             ' der KeyValueBlock
             '-----
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Engine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
         End If
 
         ' Leaves a 2-unit gap between the text and the diagram.
@@ -441,3 +422,4 @@ Partial Public Class PrintRangeAuslegung
 
 
 End Class
+End Namespace
