@@ -327,6 +327,16 @@ Namespace Galnelio.Artikel
 #End Region
 
 #Region "Funktionen"
+        ''' <summary>
+        ''' Wirkungsgradkurven je Eingangsspannung (leer, wenn die Datenbank keine hat).
+        ''' </summary>
+        Public Property ArrWechselrichterWirkungsgradkurven As Galnelio.Datentypen.WechselrichterWirkungsgradkurve() = New Galnelio.Datentypen.WechselrichterWirkungsgradkurve() {}
+
+        ''' <summary>
+        ''' Wie die Auslegung die Stränge auf die MPP-Tracker verteilt.
+        ''' </summary>
+        Public Property AuslegungsVariante As Galnelio.Auslegung.[Enum].AuslegungsVariante
+
         ' The terminal count, input voltage and current and the built-in disconnector under the
         ' names the calculating wiring (Galnelio.Verschaltung) reads them by.
         Public ReadOnly Property AnzahlAnschlussklemmen As Integer
@@ -542,6 +552,7 @@ Namespace Galnelio.Artikel
                 Case "Einschaltleistung_W" : m_Einschaltleistung_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "Eigenverbrauch_W" : m_Eigenverbrauch_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "DCFreischalter" : m_DCFreischalter = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "AuslegungsVariante" : AuslegungsVariante = CType(Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0), Galnelio.Auslegung.[Enum].AuslegungsVariante)
                 Case "WechselrichterTechnologie"
                     m_WechselrichterTechnologie = New Galnelio.Typ.WechselrichterTechnologie()
                     m_WechselrichterTechnologie.ReadXml(p_reader)
@@ -595,6 +606,7 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Einschaltleistung_W", XmlConvert.ToString(m_Einschaltleistung_W))
             p_writer.WriteElementString("Eigenverbrauch_W", XmlConvert.ToString(m_Eigenverbrauch_W))
             p_writer.WriteElementString("DCFreischalter", XmlConvert.ToString(m_DCFreischalter))
+            p_writer.WriteElementString("AuslegungsVariante", XmlConvert.ToString(CInt(AuslegungsVariante)))
             If m_WechselrichterTechnologie IsNot Nothing Then
                 p_writer.WriteStartElement("WechselrichterTechnologie")
                 m_WechselrichterTechnologie.WriteXml(p_writer)
