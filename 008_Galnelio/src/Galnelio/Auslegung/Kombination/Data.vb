@@ -49,6 +49,43 @@ Namespace Galnelio.Auslegung.Kombination
             Return m_Speicher IsNot Nothing
         End Function
 
+        ' The storage and its shares under the names the design views read them by.
+        Public ReadOnly Property Akku As Galnelio.Artikel.PvSpeicher
+            Get
+                Return m_Speicher
+            End Get
+        End Property
+
+        Public ReadOnly Property AkkuAuslegung As Galnelio.Artikel.PvSpeicher
+            Get
+                Return m_Speicher
+            End Get
+        End Property
+
+        Public ReadOnly Property HasPvSpeicher As Boolean
+            Get
+                Return hatPvSpeicher()
+            End Get
+        End Property
+
+        Public Function hatSpeicher() As Boolean
+            Return hatPvSpeicher()
+        End Function
+
+        Public Property Eigenverbrauchsquote As Double
+            Get
+                Return Eigenverbrauchsanteil
+            End Get
+            Set(value As Double)
+                Eigenverbrauchsanteil = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Anteil des Verbrauchs, den die Anlage mit Speicher selbst deckt (0 bis 1).
+        ''' </summary>
+        Public Property Autarkiequote As Double
+
         Public Function getEigenverbrauchsanteil() As Double
             Return Eigenverbrauchsanteil
         End Function
