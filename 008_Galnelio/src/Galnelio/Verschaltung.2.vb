@@ -36,15 +36,15 @@ Partial Public Class Verschaltung
         ' False.
         If Wechselrichter.LeistungsfaktorCosPhiMin_absolut > p_LeistungsfaktorCosPhi_absolut Then
 
-            Verschattung_Geben(CDec(Wechselrichter.LeistungsfaktorCosPhiMin_absolut))
+            LeistungsfaktorCosPhi_absolut = CDec(Wechselrichter.LeistungsfaktorCosPhiMin_absolut)
 
-            DCFreischalterNach_PV_Modulverteiler = True
+            CosPhiWarnung = True
 
         Else
 
-            Verschattung_Geben(p_LeistungsfaktorCosPhi_absolut)
+            LeistungsfaktorCosPhi_absolut = p_LeistungsfaktorCosPhi_absolut
 
-            DCFreischalterNach_PV_Modulverteiler = False
+            CosPhiWarnung = False
 
         End If
 
@@ -85,7 +85,7 @@ Partial Public Class Verschaltung
 
             ' Supplied distributor stages are taken over as given rather than selected anew. A
             ' Nothing argument leaves the stage unset.
-            ModulverteilerStufe_ModulverteilerStufe1(p_ModulverteilerStufe1.Clone())
+            ModulverteilerStufe1 = p_ModulverteilerStufe1.Copy()
 
 
         End If
@@ -93,7 +93,7 @@ Partial Public Class Verschaltung
 
         If p_ModulverteilerStufe2 IsNot Nothing Then
 
-            ModulverteilerStufe_ModulverteilerStufe2(p_ModulverteilerStufe2.Clone)
+            ModulverteilerStufe2 = p_ModulverteilerStufe2.Copy()
 
 
         End If
@@ -101,7 +101,7 @@ Partial Public Class Verschaltung
         If p_DCFreischalterStufe IsNot Nothing Then
 
 
-            DCFreischalterStufeGeben_DCFreischalterStufe(p_DCFreischalterStufe.Clone())
+            DCFreischalterStufe = p_DCFreischalterStufe.Copy()
 
 
         End If
@@ -109,7 +109,7 @@ Partial Public Class Verschaltung
         If p_Reduzierungskasten IsNot Nothing Then
 
 
-            ReduzierungskastenGeben_Reduzierungskasten(p_Reduzierungskasten.Clone())
+            Reduzierungskasten = p_Reduzierungskasten.Copy()
 
 
         End If
@@ -117,7 +117,7 @@ Partial Public Class Verschaltung
         If p_Adapterstufe IsNot Nothing Then
 
 
-            AdapterStufeGeben_AdapterStufe(p_Adapterstufe.Clone())
+            AdapterStufe = p_Adapterstufe.Copy()
 
 
         End If
@@ -127,13 +127,13 @@ Partial Public Class Verschaltung
         If p_Verkabelung IsNot Nothing Then
 
 
-            VerkabelungGeben_VerkabelungNachbarverkabelung(p_Verkabelung.Clone())
+            Verkabelung = p_Verkabelung.Copy()
 
         Else
 
             ' After this constructor, Verkabelung is never Nothing. An empty Verkabelung is used
             ' when the caller gives none.
-            VerkabelungGeben_VerkabelungNachbarverkabelung(New Verkabelung)
+            Verkabelung = New Verkabelung
 
 
         End If
@@ -143,15 +143,15 @@ Partial Public Class Verschaltung
         ' and cabling are set, and only the flag and the value passed on depend on it.
         If Wechselrichter.LeistungsfaktorCosPhiMin_absolut > p_LeistungsfaktorCosPhi_absolut Then
 
-            Verschattung_Geben(CDec(Wechselrichter.LeistungsfaktorCosPhiMin_absolut))
+            LeistungsfaktorCosPhi_absolut = CDec(Wechselrichter.LeistungsfaktorCosPhiMin_absolut)
 
-            DCFreischalterNach_PV_Modulverteiler = True
+            CosPhiWarnung = True
 
         Else
 
-            Verschattung_Geben(p_LeistungsfaktorCosPhi_absolut)
+            LeistungsfaktorCosPhi_absolut = p_LeistungsfaktorCosPhi_absolut
 
-            DCFreischalterNach_PV_Modulverteiler = False
+            CosPhiWarnung = False
 
         End If
 

@@ -78,16 +78,16 @@ Partial Public Class Verschaltung : Implements System.Xml.Serialization.IXmlSeri
                 End If
             Next
 
-            If Me.ModulverteilerStufe1 IsNot Nothing Then .ModulverteilerStufe1 = Me.ModulverteilerStufe1.KonvertToAuslegung()
-            If Me.ModulverteilerStufe2 IsNot Nothing Then .ModulverteilerStufe2 = Me.ModulverteilerStufe2.KonvertToAuslegung()
+            If Me.ModulverteilerStufe1 IsNot Nothing Then .ModulverteilerStufe1 = Me.ModulverteilerStufe1.KonvertiereZuMVS()
+            If Me.ModulverteilerStufe2 IsNot Nothing Then .ModulverteilerStufe2 = Me.ModulverteilerStufe2.KonvertiereZuMVS()
 
-            If m_YSteckerStufe IsNot Nothing Then .YStecker = m_YSteckerStufe.KonvertToAuslegung()
+            If m_YSteckerStufe IsNot Nothing Then .YStecker = m_YSteckerStufe.KonvertiereZuYSS()
 
             If Me.AdapterStufe IsNot Nothing Then .AdapterStufe = Me.AdapterStufe.KonvertToAuslegung()
 
-            If Me.DCFreischalterStufe IsNot Nothing Then .DCFreischalterStufe = Me.DCFreischalterStufe.KonvertToAuslegung()
+            If Me.DCFreischalterStufe IsNot Nothing Then .DCFreischalterStufe = Me.DCFreischalterStufe.KonvertiereZuFSS()
 
-            If Me.Reduzierungskasten IsNot Nothing Then .Reduzierungskasten = Me.Reduzierungskasten.KonvertToAuslegung()
+            If Me.Reduzierungskasten IsNot Nothing Then .Reduzierungskasten = Me.Reduzierungskasten.KonvertiereZuRZS()
 
             .VerschaltungsLeistungsfaktor_cosPhi = Me.LeistungsfaktorCosPhi_absolut
         End With

@@ -24,6 +24,14 @@ Namespace Galnelio.Auslegung
         Public Property Cabrio As Boolean
         Public Property VerschaltungsLeistungsfaktor_cosPhi As Decimal = 1D
 
+        ' Die Zubehörstufen zwischen Strängen und Wechselrichter, wie KonvertToVerschaltung sie setzt.
+        Public Property ModulverteilerStufe1 As Galnelio.Auslegung.Stufe.Modulverteiler
+        Public Property ModulverteilerStufe2 As Galnelio.Auslegung.Stufe.Modulverteiler
+        Public Property YStecker As Galnelio.Auslegung.Stufe.YStecker
+        Public Property AdapterStufe As Galnelio.Auslegung.Stufe.Adapter
+        Public Property DCFreischalterStufe As Galnelio.Auslegung.Stufe.Freischalter
+        Public Property Reduzierungskasten As Galnelio.Auslegung.Stufe.Reduzierer
+
         ''' <summary>
         ''' Die Anschlussklemmen unter dem Namen, unter dem KonvertToVerschaltung sie setzt.
         ''' </summary>

@@ -163,6 +163,17 @@ Namespace Galnelio.Stufe
 
 #Region "Eigenschaften"
 
+        ''' <summary>
+        ''' Datensatz dieser Stufe für die Auslegung (Anzahl, Stecker, Buchse).
+        ''' </summary>
+        Public Function KonvertToAuslegung() As Galnelio.Auslegung.Stufe.Adapter
+            Dim result As New Galnelio.Auslegung.Stufe.Adapter
+            result.Anzahl = Me.Anzahl
+            result.AdapterStecker = m_AdapterStecker
+            result.AdapterBuchse = m_AdapterBuchse
+            Return result
+        End Function
+
         Public Property AdapterStecker() As Galnelio.Artikel.Verbindung
             Get
                 Return m_AdapterStecker
