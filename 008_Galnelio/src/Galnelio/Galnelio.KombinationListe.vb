@@ -307,6 +307,13 @@ Public Class KombinationListe
 
     End Sub
 
+    ''' <summary>
+    ''' addKombination under the name the design search calls it by.
+    ''' </summary>
+    Public Function addVerschaltungsOption(ByVal p_neueKombination As Kombination, ByVal p_DachID As Integer) As Boolean
+        Return addKombination(p_neueKombination, p_DachID)
+    End Function
+
     Public Function addKombination(ByVal p_neueKombination As Kombination, ByVal p_DachID As Integer) As Boolean
 
         Dim arrKombinationen As List(Of Kombination)

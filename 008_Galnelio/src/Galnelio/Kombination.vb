@@ -334,6 +334,17 @@ Partial Public Class Kombination
 
     End Sub
     ''' <summary>
+    ''' addVerschaltung under the name the design search calls it by.
+    ''' </summary>
+    Public Sub setVerschaltung(ByVal p_neueVerschaltung As Verschaltung)
+        addVerschaltung(p_neueVerschaltung)
+    End Sub
+
+    Public Function Kopie() As Kombination
+        Return Copy()
+    End Function
+
+    ''' <summary>
     ''' Entfernt die Verschaltung mit dem angegebenen Index
     ''' </summary>
     Public Sub removeVerschaltung(ByVal p_ToDeleteVerschaltungIndex As Integer)

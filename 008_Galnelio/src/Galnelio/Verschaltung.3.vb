@@ -283,6 +283,10 @@ Partial Public Class Verschaltung
         Return Galnelio.Helper.XML.XMLStringToBoolean(p_Wert, p_Standard)
     End Function
 
+    Public Function Kopie() As Verschaltung
+        Return Me.Copy()
+    End Function
+
     Public Property ModulverteilerStufe1() As Galnelio.Stufe.Modulverteiler
         Get
             Return m_ModulverteilerStufe1
