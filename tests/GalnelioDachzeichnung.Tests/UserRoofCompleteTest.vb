@@ -64,10 +64,50 @@ Public Class UserRoofCompleteTest
             Assert.Equal(6, gelesen.ListePVModule.Count)
             ' The roof covering of the drawing's data is saved with it.
             Assert.Equal(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ.TextKey, gelesen.Dacheindeckung.TextKey)
+
+            ' Removing the first module leaves 6 - 1 = 5; the module's area goes back to the free
+            ' roof area, which the placement preparation computes.
+            dach.RoofElemente1.VorbereitenModulplatzierung()
+            dach.RoofElemente1.DeleteModul(0)
+            Assert.Equal(5, dach.RoofElemente1.ListePVModule.Count)
             For i As Integer = 0 To 5
                 Assert.Equal(gespeichert.ListePVModule(i).Position_m, gelesen.ListePVModule(i).Position_m)
             Next
         End Using
     End Sub
+
+    ' A rail laid for module field 1 is saved with the drawing and read back into a new control:
+    ' it comes back once, still assigned to module field 1.
+    <Fact>
+    Public Sub Schiene_SpeichernUndLesen()
+        Dim gespeichert As Dachzeichnung
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.RoofElemente1.ListeSchienen.Add(New Controls.Rail(New PointF(100, 50), 1, dach.RoofElemente1, New SizeF(300, 4), New List(Of Integer) From {1}, Nothing))
+            gespeichert = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+        End Using
+        gespeichert.ListeDachEckpunkte = RechteckDach().ListeDachEckpunkte
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.DatenZeichnung = gespeichert
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(gespeichert)
+            Assert.Equal(1, dach.RoofElemente1.ListeSchienen.Count)
+            Assert.Equal(New List(Of Integer) From {1}, dach.RoofElemente1.ListeSchienen(0).modulfeldIDList)
+        End Using
+    End Sub
+
+    Private Shared Function RechteckDach() As Dachzeichnung
+        Dim daten As New Dachzeichnung()
+        daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+            New RoofPoint(0, "", New PointF(0, 0)),
+            New RoofPoint(1, "", New PointF(10000, 0)),
+            New RoofPoint(2, "", New PointF(10000, 6000)),
+            New RoofPoint(3, "", New PointF(0, 6000))}
+        Return daten
+    End Function
 
 End Class
