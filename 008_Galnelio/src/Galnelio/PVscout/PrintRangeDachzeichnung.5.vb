@@ -37,13 +37,13 @@ Partial Public Class PrintRangeDachzeichnung
         Me.PrintEngine.RotateTransform(-90) ' Grad 
         ' The rectangle starts at the rotated origin, so w runs upward from (x, y) on the page and
         ' h runs to the right.
-        Me.PrintEngine.TextRectangle(String.Concat(Sprache.Text(40454), value, p_TextZusatz), fontMasspfeil, Color.Black, New Rectangle(0, 0, w, h), Galnelio.Druck.PrintEngine.Alignment.MiddleCenter)
+        Me.PrintEngine.TextRectangle(String.Concat(Galnelio.Sprache.Sprache.getText(40454), value, p_TextZusatz), fontMasspfeil, Color.Black, New Rectangle(0, 0, w, h), Galnelio.Druck.PrintEngine.Alignment.MiddleCenter)
         Me.PrintEngine.RotateTransform(90)
         Me.PrintEngine.TranslateTransform(-x, -y)
     End Sub
 
     Private Sub printBeschriftungWagrecht(ByVal x As Single, ByVal y As Single, ByVal value As String, ByVal fontMasspfeil As Font, ByVal w As Single, ByVal h As Single, Optional ByVal p_TextZusatz As String = "")
-        Me.PrintEngine.TextRectangle(String.Concat(Sprache.Text(40454), value, p_TextZusatz), fontMasspfeil, Color.Black, New RectangleF(x, y, w, h), Galnelio.Druck.PrintEngine.Alignment.MiddleCenter)
+        Me.PrintEngine.TextRectangle(String.Concat(Galnelio.Sprache.Sprache.getText(40454), value, p_TextZusatz), fontMasspfeil, Color.Black, New RectangleF(x, y, w, h), Galnelio.Druck.PrintEngine.Alignment.MiddleCenter)
     End Sub
 
     ''' <summary>

@@ -31,7 +31,7 @@ Namespace Galnelio.PVscout
         ' rather than skip the drawing.
         If DirectCast(DDZ.GestellTyp, Global.PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC) IsNot Nothing AndAlso _
            DirectCast(DDZ.GestellTyp, Global.PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Hersteller IsNot Nothing AndAlso _
-           DirectCast(DDZ.GestellTyp, Global.PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Hersteller.Name.IndexOf(Sprache.getString(48686)) <> -1 Then
+           DirectCast(DDZ.GestellTyp, Global.PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Hersteller.Name.IndexOf(Galnelio.Sprache.Sprache.getText(48686)) <> -1 Then
 
           ' Drawings that are not DatenDachzeichnung are passed over without printing anything.
           Select Case True
@@ -41,7 +41,7 @@ Namespace Galnelio.PVscout
 
                 'Aluminium
                 '##########################################################################
-                wHoeheAlu = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Sprache.getString(48696)))
+                wHoeheAlu = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(48696)))
                 ' Moves the area below the headline and shrinks its height by the same amount, so
                 ' the first line does not overprint the headline.
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAlu)
@@ -49,24 +49,24 @@ Namespace Galnelio.PVscout
                 ' Each call returns the area left below the line it printed. It must be assigned
                 ' back, or the next line lands on top of this one. Every key gets the same
                 ' localized suffix appended.
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
-                                                        Sprache.getString(48930), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49064), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49214), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(48808)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(48930), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(48944)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49064), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49078)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49214), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49230)) & Galnelio.Sprache.Sprache.getText(27256), _
                                                         DirectCast(DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).Material.ToString(), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49494), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49638), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49780), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49896), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
-                                                        Sprache.getString(50012), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49358)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49494), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49506)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49638), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49652)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49780), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49786)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49896), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49902)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(50012), wDachEbene)
 
                 Me.transformRectangleF(p_printingArea, 0, wHoeheAlu * 2)
                 aluGedruckt = True
@@ -75,29 +75,29 @@ Namespace Galnelio.PVscout
 
                 'andere Materialien
                 '##########################################################################
-                wHoeheAndere = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Sprache.getString(50024)))
+                wHoeheAndere = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(50024)))
                 p_printingArea = Me.transformRectangleF(p_printingArea, 0, wHoeheAndere)
 
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48808)) & Sprache.getString(27256), _
-                                                        Sprache.getString(48930), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(48944)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49064), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49078)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49214), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49230)) & Sprache.getString(27256), _
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(48808)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(48930), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(48944)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49064), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49078)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49214), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49230)) & Galnelio.Sprache.Sprache.getText(27256), _
                                                         DirectCast(DDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung).Material.ToString(), wDachEbene)
                 ' Unlike the aluminium block, this value is the fixed number 0.7, formatted with a
                 ' localized format string and followed by a localized unit text.
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49358)) & Sprache.getString(27256), _
-                                                        (0.7).ToString(Sprache.getString(18810)) & Sprache.getString(50140), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49506)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49638), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49652)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49780), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49786)) & Sprache.getString(27256), _
-                                                        Sprache.getString(49896), wDachEbene)
-                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Sprache.getString(49902)) & Sprache.getString(27256), _
-                                                        Sprache.getString(50012), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49358)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        (0.7).ToString(Galnelio.Sprache.Sprache.getText(18810)) & Galnelio.Sprache.Sprache.getText(50140), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49506)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49638), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49652)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49780), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49786)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(49896), wDachEbene)
+                p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Galnelio.Sprache.Sprache.getText(49902)) & Galnelio.Sprache.Sprache.getText(27256), _
+                                                        Galnelio.Sprache.Sprache.getText(50012), wDachEbene)
 
                 Me.transformRectangleF(p_printingArea, 0, wHoeheAndere * 2)
                 andereGedruckt = True

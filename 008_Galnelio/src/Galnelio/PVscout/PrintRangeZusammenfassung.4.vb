@@ -15,11 +15,11 @@ Partial Public Class PrintRangeZusammenfassung
         Dim l_rangeHeaderWidth As Single = p_printingArea.Width / 4
 
         ' Druck
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenAnwender), String.Empty, l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenAnwender), String.Empty, l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         ' Druck
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenFirma), If(p_kontakt IsNot Nothing, p_kontakt.Firma, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenFirma), If(p_kontakt IsNot Nothing, p_kontakt.Firma, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         ' After each value row, X moves left by half the width of the returned area, e.g. a width
@@ -30,42 +30,42 @@ Partial Public Class PrintRangeZusammenfassung
         ' with empty values.
         If p_kontakt IsNot Nothing Then
             ' Druck
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenName), p_kontakt.ToString(), l_rangeHeaderWidth, _
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenName), p_kontakt.ToString(), l_rangeHeaderWidth, _
                                          String.Empty, 0.0F, True)
             ' This shift stays inside the If so that it only follows a printed name row.
             p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
         End If
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenTelefon), If(p_kontakt IsNot Nothing, p_kontakt.Telefon, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenTelefon), If(p_kontakt IsNot Nothing, p_kontakt.Telefon, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenTelefon2), If(p_kontakt IsNot Nothing, p_kontakt.Mobil, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenTelefon2), If(p_kontakt IsNot Nothing, p_kontakt.Mobil, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenFax), If(p_kontakt IsNot Nothing, p_kontakt.Fax, String.Empty), l_rangeHeaderWidth, _
-                                     String.Empty, 0.0F, True)
-
-        p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
-
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenEmail), If(p_kontakt IsNot Nothing, p_kontakt.Email, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenFax), If(p_kontakt IsNot Nothing, p_kontakt.Fax, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenHomepage), If(p_kontakt IsNot Nothing, p_kontakt.Homepage, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenEmail), If(p_kontakt IsNot Nothing, p_kontakt.Email, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenStrasse), If(p_kontakt IsNot Nothing, p_kontakt.Strasse, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenHomepage), If(p_kontakt IsNot Nothing, p_kontakt.Homepage, String.Empty), l_rangeHeaderWidth, _
+                                     String.Empty, 0.0F, True)
+
+        p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
+
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenStrasse), If(p_kontakt IsNot Nothing, p_kontakt.Strasse, String.Empty), l_rangeHeaderWidth, _
                              String.Empty, 0.0F, True)
 
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Sprache.Text(Helper.Analysedaten.KontaktdatenOrt), If(p_kontakt IsNot Nothing, p_kontakt.Ort, String.Empty), l_rangeHeaderWidth, _
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(Helper.Analysedaten.KontaktdatenOrt), If(p_kontakt IsNot Nothing, p_kontakt.Ort, String.Empty), l_rangeHeaderWidth, _
                                      String.Empty, 0.0F, True)
 
         p_printingArea.X = p_printingArea.X - (p_printingArea.Width / 2)
