@@ -18,9 +18,9 @@ Partial Public Class PrintRangeAuslegung
 
             ' The title goes in the top caption band. The count is centred over the full diagram
             ' height, so it sits at the middle line beside the connector lines.
-            g.DrawString(g.GetCaption(27790), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
+            PrintEngine.doPrintText(PrintEngine.getText(27790), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
 
-            g.DrawString(g.GetCaption(27746) & CStr(p_verschaltung.Y_Stecker.AnzahlVerteiler), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
+            PrintEngine.doPrintText(PrintEngine.getText(27746) & CStr(p_verschaltung.Y_Stecker.AnzahlVerteiler), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
             Dim pvGenFlaeche As Single = berechneBreite(m_AuslegungProcentPVGeneratorWidth)
 
@@ -30,9 +30,9 @@ Partial Public Class PrintRangeAuslegung
             Dim p_offsetStrich As Single = pvGenFlaeche * m_AusleungProcentAbstandZwischenPVFelderSize / 2
             p_offsetStrich += pvGenFlaeche * m_AuslegungProcentKleinesFeldZuGrossenFeldSize / 2
 
-            g.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2) - p_offsetStrich, m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2) - p_offsetStrich, m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
 
-            g.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2) + p_offsetStrich, m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
+            PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2) + p_offsetStrich, m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
 
         Else
 
@@ -76,7 +76,7 @@ Partial Public Class PrintRangeAuslegung
         If (p_verschaltung.Modulverteiler2 IsNot Nothing) Then
             AnzahlVerteilerStr = p_verschaltung.Modulverteiler2.AnzahlVerteiler
         End If
-        zeichenVerteilerX(p_periphgerieAnzeigen, g.GetCaption(27848) & "Y-String", m_AuslegungProcentModulverteiler2Width, False, CStr(AnzahlVerteilerStr))
+        zeichenVerteilerX(p_periphgerieAnzeigen, PrintEngine.getText(27848) & "Y-String", m_AuslegungProcentModulverteiler2Width, False, CStr(AnzahlVerteilerStr))
 
     End Sub
 
@@ -105,7 +105,7 @@ Partial Public Class PrintRangeAuslegung
         If (p_verschaltung.Modulverteiler1 IsNot Nothing) Then
             AnzahlVerteilerStr = p_verschaltung.Modulverteiler1.AnzahlVerteiler
         End If
-        zeichenVerteilerX(p_periphgerieAnzeigen, g.GetCaption(27848) & "Modulverteiler", m_AuslegungProcentModulverteiler1Width, False, CStr(AnzahlVerteilerStr))
+        zeichenVerteilerX(p_periphgerieAnzeigen, PrintEngine.getText(27848) & "Modulverteiler", m_AuslegungProcentModulverteiler1Width, False, CStr(AnzahlVerteilerStr))
 
     End Sub
 
@@ -131,7 +131,7 @@ Partial Public Class PrintRangeAuslegung
 
     Private Sub druckeVerschaltungDCTrennschalterSchaltbild(p_periphgerieAnzeigen As Boolean, p_verschaltung As Auslegung.Verschaltung)
 
-        zeichenVerteilerX(p_periphgerieAnzeigen, CStr(g.GetCaption(27918)), m_AuslegungProcentDCTrennschalterWidth, True, CStr(GetAnzahlDCTrennschalter(p_verschaltung)))
+        zeichenVerteilerX(p_periphgerieAnzeigen, CStr(PrintEngine.getText(27918)), m_AuslegungProcentDCTrennschalterWidth, True, CStr(GetAnzahlDCTrennschalter(p_verschaltung)))
 
     End Sub
 
@@ -161,19 +161,19 @@ Partial Public Class PrintRangeAuslegung
         ' negative if the width exceeds the diagram height.
         Dim p_offsetTop As Single = (m_AuslegungSchaltbildHeight - p_width) / 2
 
-        g.DrawString(g.GetCaption(27988), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
+        PrintEngine.doPrintText(PrintEngine.getText(27988), m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
 
         ' The inset by the padding keeps both captions inside the square's border.
         Dim Wechselrichter_soll_Zeichen_rectangle As New Rectangle(m_CursorX + m_AuslegungImRahmenPaddingWechselrichterZeichen, m_CursorY + p_offsetTop + m_AuslegungImRahmenPaddingWechselrichterZeichen, (p_width - 2 * m_AuslegungImRahmenPaddingWechselrichterZeichen), (p_width - 2 * m_AuslegungImRahmenPaddingWechselrichterZeichen))
 
-        g.DrawString(g.GetCaption(22752), m_fontArial10Regular, Wechselrichter_soll_Zeichen_rectangle, PrintEngine.Alignment.TopLeft)
-        g.DrawString(g.GetCaption(22738), m_fontArial10Regular, Wechselrichter_soll_Zeichen_rectangle, PrintEngine.Alignment.BottomRight)
+        PrintEngine.doPrintText(PrintEngine.getText(22752), m_fontArial10Regular, Wechselrichter_soll_Zeichen_rectangle, PrintEngine.Alignment.TopLeft)
+        PrintEngine.doPrintText(PrintEngine.getText(22738), m_fontArial10Regular, Wechselrichter_soll_Zeichen_rectangle, PrintEngine.Alignment.BottomRight)
 
-        g.DrawRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetTop, p_width, p_width)
+        PrintEngine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetTop, p_width, p_width)
 
         ' The diagonal runs from bottom left to top right, splitting the square between the two
         ' captions.
-        g.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetTop + p_width, m_CursorX + p_width, m_CursorY + p_offsetTop)
+        PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetTop + p_width, m_CursorX + p_width, m_CursorY + p_offsetTop)
 
         m_CursorX += p_width
 
@@ -201,7 +201,7 @@ Partial Public Class PrintRangeAuslegung
 
             Dim p_offsetSchirm As Single = (m_AuslegungSchaltbildHeight - p_offSet) / 2
 
-            g.DrawString(c_ModulverteilerName, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
+            PrintEngine.doPrintText(c_ModulverteilerName, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungImRahmenOffsetTopFuerBeschriftung), PrintEngine.Alignment.MiddleCenter)
 
             If p_AnzahlVerteiler IsNot Nothing Then
 
@@ -210,13 +210,13 @@ Partial Public Class PrintRangeAuslegung
                     ' A count of zero prints no count label. Only the title and the box are drawn.
                     If p_AnzahlVerteiler <> 0 Then
 
-                        g.DrawString(g.GetCaption(27746) & p_AnzahlVerteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
+                        PrintEngine.doPrintText(PrintEngine.getText(27746) & p_AnzahlVerteiler, m_fontArial8Regular, New Rectangle(m_CursorX, m_CursorY, p_width, m_AuslegungSchaltbildHeight), PrintEngine.Alignment.MiddleCenter)
 
                     End If
                 End If
             End If
 
-            g.DrawRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetSchirm, p_width, p_offSet)
+            PrintEngine.doPrintRectangle(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + p_offsetSchirm, p_width, p_offSet)
 
         Else
 
@@ -230,7 +230,7 @@ Partial Public Class PrintRangeAuslegung
     End Sub
     Private Sub zeichneVerbindungsStreckeZwischenPherepherie(p_width As Single)
 
-        g.DrawLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2), m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
+        PrintEngine.doPrintLine(m_penBlackAuslegungNormal, m_CursorX, m_CursorY + (m_AuslegungSchaltbildHeight / 2), m_CursorX + p_width, m_CursorY + (m_AuslegungSchaltbildHeight / 2))
 
     End Sub
 
