@@ -6,7 +6,7 @@ Partial Public Class FrmWechselrichter
     ''' German and English names. For example, "WR 5000" becomes "WR 5000 - Copy - 1". The model
     ''' name is only checked for the suffix and is never renamed.
     ''' </summary>
-    Private Sub renameWRWegenKopieren(ByRef p_newWR As Artikel.Wechselrichter, Optional ByVal p_i As Integer = -1)
+    Private Sub renameWRWegenKopieren(ByRef p_newWR As PVscout.Artikel.Wechselrichter, Optional ByVal p_i As Integer = -1)
 
         Dim suffix As Object = " - " & My.Resources.Copy & " - "
 
@@ -43,14 +43,14 @@ Partial Public Class FrmWechselrichter
             Exit Sub
         End If
 
-        For Each wr As Artikel.Wechselrichter In m_WrListBenutzer
+        For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
 
             ' A row is matched by model (column 1) and type text (column 2). Only the first
             ' matching inverter is copied.
             If wr.modell.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
                 If wr.typ.ToString().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
 
-                    Dim newWR = CType(wr.Clone(), Artikel.Wechselrichter)
+                    Dim newWR = CType(wr.Clone(), PVscout.Artikel.Wechselrichter)
 
                     renameWRWegenKopieren(newWR)
 
@@ -96,13 +96,13 @@ Partial Public Class FrmWechselrichter
             Exit Sub
         End If
 
-        Dim tmpWrList As New List(Of Artikel.Wechselrichter)
+        Dim tmpWrList As New List(Of PVscout.Artikel.Wechselrichter)
         tmpWrList = m_WrListBenutzer
 
         ' tmpWrList is the same list as m_WrListBenutzer, so Remove changes the list being
         ' enumerated. The Exit Sub after the match must stay, or the next iteration of the loop
         ' would throw.
-        For Each removeWR As Artikel.Wechselrichter In tmpWrList
+        For Each removeWR As PVscout.Artikel.Wechselrichter In tmpWrList
 
             If Me.lvListeOverview.SelectedItems(0).Tag = removeWR Then
 
@@ -139,7 +139,7 @@ Partial Public Class FrmWechselrichter
         If Not m_WrListBenutzer Is Nothing Then
             If Not Me.lvListeOverview.SelectedItems(0) Is Nothing Then
 
-                For Each wr As Artikel.Wechselrichter In m_WrListBenutzer
+                For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
 
                     If wr.modell.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
                         If wr.typ.ToString().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then

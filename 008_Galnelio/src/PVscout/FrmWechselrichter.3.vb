@@ -6,7 +6,7 @@ Partial Public Class FrmWechselrichter
     ''' MPP minimum voltage, output voltage, maximum nominal voltage, frequency, maximum efficiency
     ''' and MPP tracker count are all filled and greater than 0.
     ''' </summary>
-    Private Function getBenutzerWechslerichter() As Artikel.Wechselrichter
+    Private Function getBenutzerWechslerichter() As PVscout.Artikel.Wechselrichter
         If [String].IsNullOrEmpty(txtBezeichnung.Text) Then Return Nothing
         If [String].IsNullOrEmpty(txtPacNenn.Text) OrElse txtPacNenn.getValueAsDecimal() <= 0 Then Return Nothing
         If [String].IsNullOrEmpty(txtEingangsspannungMin.Text) OrElse txtEingangsspannungMin.getValueAsDecimal() <= 0 Then Return Nothing
@@ -18,7 +18,7 @@ Partial Public Class FrmWechselrichter
         If [String].IsNullOrEmpty(txtMaxWirkungsgrad.Text) OrElse txtMaxWirkungsgrad.getValueAsDecimal() <= 0 Then Return Nothing
         If [String].IsNullOrEmpty(txtAnzahlMPPI.Text) OrElse txtAnzahlMPPI.getValueAsDecimal() <= 0 Then Return Nothing
 
-        Dim WR As New Artikel.Wechselrichter()
+        Dim WR As New PVscout.Artikel.Wechselrichter()
         WR.Freigabe = m_Freigabe
         Dim ListeMPPTracker As New List (Of Galnelio.Datentypen.MPPTracker)
         Dim anzahlMPPTracker As Integer = 0

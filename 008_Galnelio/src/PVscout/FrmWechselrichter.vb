@@ -19,7 +19,7 @@ Partial Public Class FrmWechselrichter
             Dim wrListe As List(Of PVscout.Artikel.Wechselrichter) = Nothing
 
             Try
-                Serialisation(Of List(Of Artikel.Wechselrichter)).startDeSerialize(dialog.FileName, wrListe, enumSerialisationType.xml, False)
+                Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startDeSerialize(dialog.FileName, wrListe, enumSerialisationType.xml, False)
             Catch ex As Exception
                 StatusManager.getInstance().addExceptionToLog(ex)
             Finally
@@ -60,11 +60,11 @@ Partial Public Class FrmWechselrichter
 
         Dim saveDlg As New SaveFileDialog
         Dim pfad As String
-        Dim wrListe As New List(Of Artikel.Wechselrichter)
+        Dim wrListe As New List(Of PVscout.Artikel.Wechselrichter)
         ' With no selected row the method returns before any dialog is shown.
-        If (ListView1.SelectedItems.Count >= 1 AndAlso Not TypeOf ListView1.SelectedItems(0).Tag Is Artikel.Wechselrichter) Then
+        If (ListView1.SelectedItems.Count >= 1 AndAlso Not TypeOf ListView1.SelectedItems(0).Tag Is PVscout.Artikel.Wechselrichter) Then
             For Each i As ListViewItem In ListView1.SelectedItems
-                For Each wr As Artikel.Wechselrichter In m_WrListBenutzer
+                For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
                     ' Rows are matched by the text of their second column against artikelName, and
                     ' only the first inverter with that name is exported.
                     If (wr.artikelName = i.SubItems(1).Text) Then
@@ -90,7 +90,7 @@ Partial Public Class FrmWechselrichter
         Dim ms As System.IO.FileStream = Nothing
         Try
             Dim oUeberschreiben As New System.IO.FileInfo(pfad)
-            Serialisation(Of List(Of Artikel.Wechselrichter)).startSerialize(saveDlg.FileName, wrListe, enumSerialisationType.xml, False)
+            Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).startSerialize(saveDlg.FileName, wrListe, enumSerialisationType.xml, False)
         Catch ex As Exception
             StatusManager.getInstance().addExceptionToLog(ex)
         Finally
@@ -106,7 +106,7 @@ end1:
     End Sub
 
     Private Sub buSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buSave.Click
-        Dim wr As Artikel.Wechselrichter
+        Dim wr As PVscout.Artikel.Wechselrichter
         aktuzuliste()
         ' New and cloned inverters are both saved as a new entry.
         If (istNeuStatus() OrElse istKlonStatus()) Then
