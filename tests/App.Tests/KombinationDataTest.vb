@@ -38,6 +38,7 @@ Public Class KombinationDataTest
         kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
 
         Assert.False(kombi.isgruppiert())
+        Assert.True(kombi.istGruppierbar())
         kombi.gruppieren()
 
         Assert.True(kombi.isgruppiert())

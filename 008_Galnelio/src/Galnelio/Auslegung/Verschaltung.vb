@@ -13,6 +13,7 @@ Namespace Galnelio.Auslegung
         Public Property Wechselrichter As Global.PVscout.Artikel.Wechselrichter
         Public Property ArrAnschlussklemmen As Galnelio.Auslegung.Anschlussklemme.DataList
         Public Property PVModul As Galnelio.Artikel.PVModul
+        Public Property Verkabelung As Galnelio.Auslegung.Verkabelung.Data
         Public Property EnergieErtrag_kWh As Double
         Public Property EnergieErtrag_Gedaempft_kWh As Double
         Public Property ErtragJahr_kWh As Decimal

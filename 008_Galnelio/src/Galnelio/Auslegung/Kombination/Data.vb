@@ -120,6 +120,20 @@ Namespace Galnelio.Auslegung.Kombination
             Return 1
         End Function
 
+        ''' <summary>
+        ''' True, wenn eine gezählte Verschaltung einer späteren gleicht (wie in Galnelio.Kombination):
+        ''' nach dem Gruppieren bleibt es True, solange gleiche Einträge in der Liste stehen.
+        ''' </summary>
+        Public Function istGruppierbar() As Boolean
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungenWieOft(i) = 0 Then Continue For
+                For j As Integer = i + 1 To m_listVerschaltungen.Count - 1
+                    If gleicheVerschaltung(m_listVerschaltungen(i), m_listVerschaltungen(j)) Then Return True
+                Next
+            Next
+            Return False
+        End Function
+
         Public Function isgruppiert() As Boolean
             Return m_listVerschaltungenWieOft.Contains(0)
         End Function
