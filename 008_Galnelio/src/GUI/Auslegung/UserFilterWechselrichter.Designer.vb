@@ -19,46 +19,46 @@ Partial Class UserFilterWechselrichter
     Private components As System.ComponentModel.IContainer
 
 
-    Friend WithEvents comboDCFreischalter As Controls.ComboBoxLanguage
-    Friend WithEvents labDCNennLeistung As Controls.LabelLanguage
-    Friend WithEvents tbDCNennLeistungVon As Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents tbDCNennLeistungBis As Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labACNennLeistung As Controls.LabelLanguage
-    Friend WithEvents tbACNennLeistungVon As Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents tbACNennLeistungBis As Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents comboDCFreischalter As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labDCNennLeistung As Galnelio.Controls.LabelLanguage
+    Friend WithEvents tbDCNennLeistungVon As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbDCNennLeistungBis As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents labACNennLeistung As Galnelio.Controls.LabelLanguage
+    Friend WithEvents tbACNennLeistungVon As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbACNennLeistungBis As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents cbACNennLeistung As System.Windows.Forms.CheckBox
-    Friend WithEvents labDCFreischalter As Controls.LabelLanguage
+    Friend WithEvents labDCFreischalter As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbDCFreischalter As System.Windows.Forms.CheckBox
     Friend WithEvents cbDCNennLeistung As System.Windows.Forms.CheckBox
-    Friend WithEvents buFilterSpeichern As Controls.ButtonLanguage
-    Friend WithEvents buFilterAnwenden As Controls.ButtonLanguage
-    Friend WithEvents lvListe As Controls.ListView
-    Friend WithEvents buFilterReset As Controls.ButtonLanguage
-    Friend WithEvents comboIndoorOutdoor As Controls.ComboBoxLanguage
-    Friend WithEvents labIndoorOutdoor As Controls.LabelLanguage
+    Friend WithEvents buFilterSpeichern As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buFilterAnwenden As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents lvListe As Galnelio.Controls.ListView
+    Friend WithEvents buFilterReset As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents comboIndoorOutdoor As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labIndoorOutdoor As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbIndoorOutdoor As System.Windows.Forms.CheckBox
-    Friend WithEvents comboTechnologie As Controls.ComboBoxLanguage
-    Friend WithEvents labTechnologie As Controls.LabelLanguage
+    Friend WithEvents comboTechnologie As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labTechnologie As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbTechnologie As System.Windows.Forms.CheckBox
-    Friend WithEvents comboAkkukompatibel As Controls.ComboBoxLanguage
-    Friend WithEvents labAkkukompatibel As Controls.LabelLanguage
+    Friend WithEvents comboAkkukompatibel As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labAkkukompatibel As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbAkkukompatibel As System.Windows.Forms.CheckBox
-    Friend WithEvents comboDCOptimizer As Controls.ComboBoxLanguage
-    Friend WithEvents labDCOptimizer As Controls.LabelLanguage
-    Friend WithEvents comboWrMitAkku As Controls.ComboBoxLanguage
-    Friend WithEvents labWrMitAkku As Controls.LabelLanguage
-    Friend WithEvents comboDatenbank As Controls.ComboBoxLanguage
-    Friend WithEvents labDatenbank As Controls.LabelLanguage
+    Friend WithEvents comboDCOptimizer As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labDCOptimizer As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboWrMitAkku As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labWrMitAkku As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboDatenbank As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents labDatenbank As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbHerstellerWr As System.Windows.Forms.CheckBox
     Private WithEvents SplitContainer_UserFilterWR As System.Windows.Forms.SplitContainer
     Private WithEvents panFilter As System.Windows.Forms.Panel
     Private WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents buAuswahlAlle As Controls.ButtonLanguage
-    Friend WithEvents buAuswahlKeine As Controls.ButtonLanguage
-    Friend WithEvents labAnzahlWechselrichterFuerAuslegung As Controls.Label
-    Friend WithEvents buAuslegungStarten As Controls.ButtonLanguage
-    Friend WithEvents buAuslegungsgrenzenBearbeiten As Controls.ButtonLanguage
-    Friend WithEvents lvHersteller As Controls.ListView
+    Friend WithEvents buAuswahlAlle As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buAuswahlKeine As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents labAnzahlWechselrichterFuerAuslegung As Galnelio.Controls.Label
+    Friend WithEvents buAuslegungStarten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buAuslegungsgrenzenBearbeiten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents lvHersteller As Galnelio.Controls.ListView
     Private WithEvents panWRHersteller As System.Windows.Forms.Panel
     Private WithEvents panAkkukompatibel As System.Windows.Forms.Panel
     Private WithEvents panWRTechnologie As System.Windows.Forms.Panel
@@ -67,21 +67,21 @@ Partial Class UserFilterWechselrichter
     Private WithEvents panDCNennleistung As System.Windows.Forms.Panel
     Private WithEvents panDCFreischalter As System.Windows.Forms.Panel
     Private WithEvents panDatenbankstand As System.Windows.Forms.Panel
-    Friend WithEvents comboFilterWaehlen As Controls.ComboBoxLanguage
+    Friend WithEvents comboFilterWaehlen As Galnelio.Controls.ComboBoxLanguage
     Private WithEvents pan_Buttons As System.Windows.Forms.Panel
-    Friend WithEvents buFilterLoeschen As Controls.ButtonLanguage
+    Friend WithEvents buFilterLoeschen As Galnelio.Controls.ButtonLanguage
     Private WithEvents tt_Auslegungsgrenzen As System.Windows.Forms.ToolTip
     Private WithEvents panAktuell As System.Windows.Forms.Panel
     Private WithEvents cbAktuell As System.Windows.Forms.CheckBox
-    Private WithEvents labAktuell As Controls.LabelLanguage
-    Friend WithEvents comboAktuell As Controls.ComboBoxLanguage
+    Private WithEvents labAktuell As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboAktuell As Galnelio.Controls.ComboBoxLanguage
     Private WithEvents panACPhasenAnzahl As System.Windows.Forms.Panel
     Private WithEvents cbAnzahlACPhasen As System.Windows.Forms.CheckBox
-    Private WithEvents labAnzahlACPhasen As Controls.LabelLanguage
-    Friend WithEvents comboAnzahlACPhasen As Controls.ComboBoxLanguage
+    Private WithEvents labAnzahlACPhasen As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboAnzahlACPhasen As Galnelio.Controls.ComboBoxLanguage
     Private WithEvents panFilterManuell As System.Windows.Forms.Panel
     Friend WithEvents cbVorhandenenFilterVerwenden As CheckBox
-    Private WithEvents labArtdesFilters As Controls.LabelLanguage
+    Private WithEvents labArtdesFilters As Galnelio.Controls.LabelLanguage
     Private WithEvents tt_GewaehlteHersteller As System.Windows.Forms.ToolTip
     Private WithEvents cm_hersteller As System.Windows.Forms.ContextMenuStrip
     Private WithEvents AlleAuswaehlenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -89,20 +89,20 @@ Partial Class UserFilterWechselrichter
     Private WithEvents AuswahlUmkehrenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents panRueckstromschutz As Panel
     Friend WithEvents cbRueckstromsicherung As CheckBox
-    Private WithEvents labRueckstromsicherung As Controls.LabelLanguage
-    Friend WithEvents tbCosPhi As Controls.TextBoxDescValueUnitLanguage
+    Private WithEvents labRueckstromsicherung As Galnelio.Controls.LabelLanguage
+    Friend WithEvents tbCosPhi As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Private WithEvents panCosPhi As System.Windows.Forms.Panel
     Private WithEvents cbCosPhi As System.Windows.Forms.CheckBox
-    Private WithEvents labCosPhi As Controls.LabelLanguage
+    Private WithEvents labCosPhi As Galnelio.Controls.LabelLanguage
     Private WithEvents panEinspeiseregelung As System.Windows.Forms.Panel
     Private WithEvents cbEinspeiseregelung As System.Windows.Forms.CheckBox
-    Private WithEvents labEinspeiseregelung As Controls.LabelLanguage
-    Private WithEvents comboEinspeiseregelung As Controls.ComboBoxLanguage
-    Private WithEvents buQuickTipCosPhi As Controls.ButtonLanguage
-    Private WithEvents btn_FilterAnpassen As Controls.ButtonLanguage
+    Private WithEvents labEinspeiseregelung As Galnelio.Controls.LabelLanguage
+    Private WithEvents comboEinspeiseregelung As Galnelio.Controls.ComboBoxLanguage
+    Private WithEvents buQuickTipCosPhi As Galnelio.Controls.ButtonLanguage
+    Private WithEvents btn_FilterAnpassen As Galnelio.Controls.ButtonLanguage
     Private WithEvents panZenlalioWechselrichter As Panel
     Private WithEvents cbNurZenlalioWechselrichter As CheckBox
-    Private WithEvents labNurZenlalioWechselrichter As Controls.LabelLanguage
+    Private WithEvents labNurZenlalioWechselrichter As Galnelio.Controls.LabelLanguage
 
     Public Event eventWerteLaden As eventWerteLadenEventHandler
     Public Event eventWerteSpeichern As eventWerteSpeichernEventHandler
