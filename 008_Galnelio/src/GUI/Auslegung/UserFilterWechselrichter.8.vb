@@ -6,7 +6,7 @@ Partial Public Class UserFilterWechselrichter
 
 #Region "Update filter: allgemeine Daten (indoor_outdoor, AC-Phasen, freischalter, akkukompatibel)"
 
-    Private Sub doFilterWechselrichterVorsotieren(ByVal p_Filter As PVGenerator.FilterWechselrichter, ByVal p_name As String)
+    Private Sub doFilterWechselrichterVorsotieren(ByVal p_Filter As Galnelio.PVGenerator.FilterWechselrichter, ByVal p_name As String)
         ' Handlers get schreibeWechselrichterListeAufGui so they can write the sorted list back to
         ' this panel.
         RaiseEvent FilterWechselrichterVorsortieren(Me, p_Filter, p_name, AddressOf schreibeWechselrichterListeAufGui)
@@ -139,7 +139,7 @@ Partial Public Class UserFilterWechselrichter
     Friend Sub buVorsotieren_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
         ' If the saved-filter checkbox is on but nothing is chosen, Filter stays Nothing and is
         ' passed on as it is.
-        Dim Filter As PVGenerator.FilterWechselrichter = Nothing
+        Dim Filter As Galnelio.PVGenerator.FilterWechselrichter = Nothing
         If Me.cbGespeicherterFilter.Checked Then
             ' gespeicherten Filter verwenden
             If Me.cboGespeicherteFilter.SelectedIndex <> -1 Then

@@ -119,7 +119,7 @@ Partial Public Class UserManuelleNachverschaltung
     ''' </summary>
     Private Function GetWechselrichterHersteller(ByVal pOriginalVerschaltung As Boolean) As List(Of String)
         Dim listHersteller As New List(Of String)
-        For Each wr As Artikel.Wechselrichter In getWechselrichterDatabase()
+        For Each wr As Galnelio.Artikel.Wechselrichter In getWechselrichterDatabase()
             If Not wr.ArtikelIstVerfuegbar Then
                 Continue For
             End If
@@ -136,7 +136,7 @@ Partial Public Class UserManuelleNachverschaltung
                 End If
                 ' The type check always uses the adjusted-wiring filter, even when the original
                 ' wiring is requested.
-                Dim l_wrTypen As List(Of Artikel.Wechselrichter) = GetWechselrichterTypen(wr.Hersteller, False)
+                Dim l_wrTypen As List(Of Galnelio.Artikel.Wechselrichter) = GetWechselrichterTypen(wr.Hersteller, False)
                 If Not l_wrTypen Is Nothing AndAlso l_wrTypen.Count > 0 Then
                     listHersteller.Add(wr.Hersteller)
                     Continue For
@@ -152,14 +152,14 @@ Partial Public Class UserManuelleNachverschaltung
     End Function
 
 
-    Private Function GetWechselrichterTypen(ByVal p_Hersteller As String, ByVal pOriginalVerschaltung As Boolean) As List(Of Artikel.Wechselrichter)
+    Private Function GetWechselrichterTypen(ByVal p_Hersteller As String, ByVal pOriginalVerschaltung As Boolean) As List(Of Galnelio.Artikel.Wechselrichter)
         ' An empty manufacturer yields an empty list without scanning the database.
         If p_Hersteller = String.Empty Then
-            Return New List(Of Artikel.Wechselrichter)
+            Return New List(Of Galnelio.Artikel.Wechselrichter)
         End If
-        Dim listWRTyp As New List(Of Artikel.Wechselrichter)
+        Dim listWRTyp As New List(Of Galnelio.Artikel.Wechselrichter)
 
-        For Each wr As Artikel.Wechselrichter In getWechselrichterDatabase()
+        For Each wr As Galnelio.Artikel.Wechselrichter In getWechselrichterDatabase()
             If Not wr.ArtikelIstVerfuegbar Then
                 Continue For
             End If
