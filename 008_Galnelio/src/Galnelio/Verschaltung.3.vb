@@ -21,6 +21,40 @@ Partial Public Class Verschaltung
 
 #End Region
 
+    ''' <summary>
+    ''' Share of the inverter's power in that of all modules, as Copy hands it on.
+    ''' </summary>
+    Public Property Leistungsgrad_WR_in_Bezug_zu_allen_Modulen() As Decimal
+
+    ''' <summary>
+    ''' The constructor Copy calls: takes every part as given (no copies). Whether Y-connectors are
+    ''' present follows from the Y-connector stage itself, so p_sindYSteckereVorhanden is not kept.
+    ''' </summary>
+    Private Sub New(ByVal p_YStecker As Galnelio.Stufe.YStecker, ByVal p_PVModul As PVModul, ByVal p_Wechselrichter As Global.PVscout.Artikel.Wechselrichter, _
+                    ByVal p_EinspeisemgmZusatzartikel As Artikel.Artikel, ByVal p_ModulverteilerStufe1 As Galnelio.Stufe.Modulverteiler, _
+                    ByVal p_ModulverteilerStufe2 As Galnelio.Stufe.Modulverteiler, ByVal p_sindYSteckereVorhanden As Boolean, ByVal p_CosPhiWarnung As Boolean, _
+                    ByVal p_DCFreischalterStufe As Galnelio.Stufe.Freischalter, ByVal p_Verkabelung As Verkabelung, ByVal p_Reduzierungskasten As Galnelio.Stufe.Reduzierer, _
+                    ByVal p_AdapterStufe As Galnelio.Stufe.Adapter, ByVal p_arrAnschlussklemmen As Anschlussklemmenliste, ByVal p_EnergieErtragUndedaempft As Decimal, _
+                    ByVal p_PerformanceRatio_prozent As Decimal, ByVal p_SolarLeistung As Decimal, ByVal p_Leistungsgrad_WR_in_Bezug_zu_allen_Modulen As Decimal)
+        Me.New()
+        m_YSteckerStufe = p_YStecker
+        m_PVModul = p_PVModul
+        m_Wechselrichter = p_Wechselrichter
+        m_EinspeisemgmZusatzartikel = p_EinspeisemgmZusatzartikel
+        m_ModulverteilerStufe1 = p_ModulverteilerStufe1
+        m_ModulverteilerStufe2 = p_ModulverteilerStufe2
+        m_CosPhiWarnung = p_CosPhiWarnung
+        m_DCFreischalterStufe = p_DCFreischalterStufe
+        m_Verkabelung = p_Verkabelung
+        m_Reduzierungskasten = p_Reduzierungskasten
+        m_AdapterStufe = p_AdapterStufe
+        m_arrAnschlussklemmen = p_arrAnschlussklemmen
+        EnergieErtragUndedaempft = p_EnergieErtragUndedaempft
+        PerformanceRatio_prozent = p_PerformanceRatio_prozent
+        SolarLeistung = p_SolarLeistung
+        Leistungsgrad_WR_in_Bezug_zu_allen_Modulen = p_Leistungsgrad_WR_in_Bezug_zu_allen_Modulen
+    End Sub
+
 #Region "Kopiert die Klasse"
     ''' <summary>
     ''' Kopiert die Klasse des Datensatzes selbst.
