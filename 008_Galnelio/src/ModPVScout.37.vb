@@ -64,7 +64,7 @@ Partial Public Module ModPVscout
       l_currentFilter = Nothing
 
       If (g_SettingsApplication.ExpertenMode AndAlso l_listFilters IsNot Nothing) Then
-        l_currentFilter = CType(l_listFilters.getFilter(g_SettingsApplication.PVModulFilterName), FilterPVModule)
+        l_currentFilter = CType(l_listFilters.getFilter(g_SettingsApplication.DefaultPVFilterName), FilterPVModule)
 
         ' The saved name can point to a filter no longer in the list, so a default filter replaces
         ' it.
@@ -80,7 +80,7 @@ Partial Public Module ModPVscout
                                       konvertierePVModulListe(getPVModulDatabase()),
                                       l_listFilters,
                                       g_SettingsApplication.ExpertenMode,
-                                      g_SettingsApplication.PVModulFilterName)
+                                      g_SettingsApplication.DefaultPVFilterName)
         End If
 
       Else

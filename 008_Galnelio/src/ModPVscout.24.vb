@@ -40,7 +40,7 @@ Partial Public Module ModPVscout
         AddHandler dlgProgrammSetting.HoleLieferantVonStandort, AddressOf g_dlgMain_HoleLieferantVonStandort
 
         'init
-        dlgProgrammSetting.init(g_SettingsApplication, AddressOf ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten, getLieferantenVonEinerKonplettenID(g_SettingsApplication.KomplettenStandortID1), New Galnelio.PVGenerator.FilterWechselrichterListe(), New Galnelio.PVGenerator.FilterPVModulListe(), p_selID)
+        dlgProgrammSetting.init(g_SettingsApplication, AddressOf ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten, getLieferantenVonEinerKonplettenID(g_SettingsApplication.DefaultStandortID), New Galnelio.PVGenerator.FilterWechselrichterListe(), New Galnelio.PVGenerator.FilterPVModulListe(), p_selID)
 
         ' Values are read back only on OK. On cancel nothing is taken from the dialog.
         If dlgProgrammSetting.ShowDialog() = Windows.Forms.DialogResult.OK Then
