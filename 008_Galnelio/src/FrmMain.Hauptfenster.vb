@@ -12,6 +12,20 @@ Partial Public Class FrmMain
     Friend WithEvents pnl_Dachvariante_DachbelegungStart As Galnelio.Controls.Panel
     Friend WithEvents pnl_Dachvariante_Auflastplanung As Galnelio.Controls.Panel
 
+    ''' <summary>Der Inhaltsbereich, in dem die Masken der Schritte stehen.</summary>
+    Public ReadOnly Property MainFrame As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Alle Bereiche des Fensters (zum Neuladen nach dem Öffnen eines Projekts).</summary>
+    Public ReadOnly Property Bereiche As Control.ControlCollection
+        Get
+            Return Me.Controls
+        End Get
+    End Property
+
 #Region "Hauptfenster aufbauen"
 
     ''' <summary>
@@ -212,15 +226,23 @@ Partial Public Class FrmMain
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
-        ' UserSubNavItem sucht den Inhaltsbereich unter dem leeren Namen.
+        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: ein Eintrag der
+        ' Unternavigation sucht den Inhaltsbereich dort unter dem leeren Namen, und der
+        ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
         Me.navUserMainFrameUserContainer.Name = ""
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
+        AddHandler Me.navUserMainFrameUserContainer.SelectedIDChanged, AddressOf navRegisterkarten_SelectedIDChangedUserMainFrame
+        AddHandler Me.subNavUserSubNavHistory.doHistoryNextFromHistory, AddressOf doHistoryNext_UserSubNavHistory
+        AddHandler Me.subNavUserSubNavHistory.doHistoryPreFromHistory, AddressOf doHistoryPre_UserSubNavHistory
 
         ' Angedockt wird vom zuletzt hinzugefügten Control an: Menü ganz oben, Statusleiste unten,
         ' der Inhaltsbereich füllt den Rest.
-        Me.Controls.Add(Me.navUserMainFrameUserContainer)
+        Me.panContentDummy = New Galnelio.Controls.Panel()
+        Me.panContentDummy.Dock = DockStyle.Fill
+        Me.panContentDummy.Controls.Add(Me.navUserMainFrameUserContainer)
+        Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
+        Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
-        Me.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.navRegisterkarten)
         Me.Controls.Add(Me.menuBarMI)
         Me.Controls.Add(Me.statusBarSI)
@@ -256,7 +278,8 @@ Partial Public Class FrmMain
 
     ''' <summary>
     ''' Bindet die Behandlungsroutinen von ModPVscout an die Events dieses Fensters, holt die
-    ''' Firmeneinstellungen und baut daraus die Navigation; füllt den Projektverlauf.
+    ''' Firmeneinstellungen und baut daraus die Navigation, legt die Masken des Inhaltsbereichs an
+    ''' und füllt den Projektverlauf.
     ''' </summary>
     Public Sub initialisieren()
         Dim einstellungen As FirmenEinstellungen = Nothing
@@ -268,6 +291,7 @@ Partial Public Class FrmMain
         If m_FirmenEinstellungen IsNot Nothing Then
             Me.buildNavigation()
         End If
+        Me.navUserMainFrameUserContainer.initUserControls()
 
         Me.LoadProjektVerlauf()
     End Sub
@@ -314,7 +338,41 @@ Partial Public Class FrmMain
 
 #End Region
 
+#Region "Verborgene Texte"
+
+    ''' <summary>Verborgener Text Nummer p_Nummer; entschlüsselt wird nichts: der Text ist die Nummer.</summary>
+    Private Shared Function ss(ByVal p_Nummer As Integer) As String
+        Return p_Nummer.ToString()
+    End Function
+
+#End Region
+
 #Region "Schritte öffnen"
+
+    ''' <summary>Pfeil "vor" des Verlaufs ein- oder ausblenden.</summary>
+    Public Sub setHistoryNextEnabled(ByVal p_enabled As Boolean)
+        Me.doHistoryNext(p_enabled)
+    End Sub
+
+    ''' <summary>Pfeil "zurück" des Verlaufs ein- oder ausblenden.</summary>
+    Public Sub setHistoryPreEnabled(ByVal p_enabled As Boolean)
+        Me.doHistoryPre(p_enabled)
+    End Sub
+
+    ''' <summary>Zeigt den Schritt p_id eines Verlaufseintrags.</summary>
+    Public Sub zeigeHistorie(ByVal p_id As String, ByVal p_VonHistory As Boolean)
+        If String.IsNullOrEmpty(p_id) Then Exit Sub
+        Me.gotoID(p_id, p_VonHistory)
+    End Sub
+
+    ''' <summary>Sanduhr zeigen, solange etwas Längeres läuft.</summary>
+    Public Sub startWartecursor()
+        Me.Cursor = Cursors.WaitCursor
+    End Sub
+
+    Public Sub stopWartecursor()
+        Me.Cursor = Cursors.Default
+    End Sub
 
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
     Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)
