@@ -11,6 +11,26 @@ Imports Galnelio.Auslegung.ZweiAchser.Verschattung
 
 Partial Public Module ModPVscout
 
+    ''' <summary>Die Standortdateien im Klartext sind in der Codepage des Systems geschrieben.</summary>
+    Private ReadOnly StandortEncoding As System.Text.Encoding = System.Text.Encoding.Default
+
+    ''' <summary>Der Ordner der Standortdateien mit Trennzeichen am Ende.</summary>
+    Private ReadOnly Property KlarTextStandortePath As String
+        Get
+            Return Galnelio.StandortListe.PfadStandorteInklSlash
+        End Get
+    End Property
+
+    ''' <summary>Die Endung der Standortdateien, verschlüsselt oder im Klartext.</summary>
+    Private Function getDateiendung(ByVal p_verschluesselt As Boolean) As String
+        Return Galnelio.StandortListe.getDateierweiterungDerStandortDateien(p_verschluesselt)
+    End Function
+
+    ''' <summary>Die Datei des Standorts (Kennung oder Name) mit ihrer Endung im Standortordner.</summary>
+    Private Function ConvertID2File(ByVal p_PfadStandorte As String, ByVal p_Standort As String, ByVal p_Dateiendung As String) As String
+        Return Path.Combine(p_PfadStandorte, p_Standort & p_Dateiendung)
+    End Function
+
     ''' <summary>
     ''' bei Weiterentwicklung sönderbedingung hinzufügen
     ''' </summary>
