@@ -633,11 +633,11 @@ Module ModPVscout
 
     ''' <summary>
     ''' Gibt dem Hauptfenster die Firmeneinstellungen mit den Navigationsschritten, aus denen es seine
-    ''' Navigation baut.
+    ''' Navigation baut (initPanelMain hat sie beim Start angelegt, bevor das Fenster entsteht, dessen
+    ''' Steuerelemente ihre Farben daraus lesen).
     ''' </summary>
     Private Sub g_dlgMain_initFirmenEinstellung(ByVal sender As Object, ByVal e As System.EventArgs, ByRef r_FirmenEinstellungen As FirmenEinstellungen)
-        BuildNavigationProxy()
-        r_FirmenEinstellungen = CType(DoStandardEinstellungenProxy(), FirmenEinstellungen)
+        r_FirmenEinstellungen = c_FirmenEinstellungen
     End Sub
 
 End Module
