@@ -626,15 +626,18 @@ Module ModPVscout
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
+        Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
+        AddHandler p_frmMain.DoHistoryNextFrmMain, AddressOf DoHistoryNextFrmMain
+        AddHandler p_frmMain.DoHistoryPreFrmMain, AddressOf DoHistoryPreFrmMain
     End Sub
 
     ''' <summary>
     ''' Gibt dem Hauptfenster die Firmeneinstellungen mit den Navigationsschritten, aus denen es seine
-    ''' Navigation baut.
+    ''' Navigation baut (initPanelMain hat sie beim Start angelegt, bevor das Fenster entsteht, dessen
+    ''' Steuerelemente ihre Farben daraus lesen).
     ''' </summary>
     Private Sub g_dlgMain_initFirmenEinstellung(ByVal sender As Object, ByVal e As System.EventArgs, ByRef r_FirmenEinstellungen As FirmenEinstellungen)
-        BuildNavigationProxy()
-        r_FirmenEinstellungen = CType(DoStandardEinstellungenProxy(), FirmenEinstellungen)
+        r_FirmenEinstellungen = c_FirmenEinstellungen
     End Sub
 
 End Module

@@ -181,6 +181,16 @@ Partial Public Class Projekt
             m_WirtProjekt = value
         End Set
     End Property
+    Private m_Daecher As New DaecherListe
+    ''' <summary>die Dachzeichnungen des Projekts, nach ID geordnet</summary>
+    Public Property Daecher() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+        Set(ByVal value As DaecherListe)
+            m_Daecher = value
+        End Set
+    End Property
     ''' <summary>die Wirtschaftlichkeitsdaten des Projekts (dasselbe Objekt wie WirtProjekt)</summary>
     Public Property Wirtschaftlichkeit() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         Get
@@ -274,11 +284,11 @@ Partial Public Class Projekt
             m_Erzeugunsgang_StandortID = value
         End Set
     End Property
-    Public Property Erzeugungsgang_PVModul As PVModul
+    Public Property Erzeugungsgang_PVModul As Galnelio.Artikel.PVModul
         Get
             Return m_Erzeugungsgang_PVModul
         End Get
-        Set(ByVal value As PVModul)
+        Set(ByVal value As Galnelio.Artikel.PVModul)
             m_Erzeugungsgang_PVModul = value
         End Set
     End Property
@@ -473,6 +483,87 @@ Partial Public Class Projekt
         End Get
         Set(ByVal value As Decimal)
             m_Preiskalkulation_Rabatt = value
+        End Set
+    End Property
+    Private m_Preiskalkulation_Aufschlag As Decimal
+    Public Property Preiskalkulation_Aufschlag() As Decimal
+        Get
+            Return m_Preiskalkulation_Aufschlag
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_Aufschlag = value
+        End Set
+    End Property
+    Private m_Preiskalkulation_ExtraZeile_Preis As Decimal
+    Public Property Preiskalkulation_ExtraZeile_Preis() As Decimal
+        Get
+            Return m_Preiskalkulation_ExtraZeile_Preis
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_ExtraZeile_Preis = value
+        End Set
+    End Property
+    Private m_Preiskalkulation_ExtraZeile_Menge As Decimal
+    Public Property Preiskalkulation_ExtraZeile_Menge() As Decimal
+        Get
+            Return m_Preiskalkulation_ExtraZeile_Menge
+        End Get
+        Set(ByVal value As Decimal)
+            m_Preiskalkulation_ExtraZeile_Menge = value
+        End Set
+    End Property
+    Private m_AuslegungsverhaeltnisBeachten As Boolean
+    Public Property AuslegungsverhaeltnisBeachten() As Boolean
+        Get
+            Return m_AuslegungsverhaeltnisBeachten
+        End Get
+        Set(ByVal value As Boolean)
+            m_AuslegungsverhaeltnisBeachten = value
+        End Set
+    End Property
+    Private m_Auslegungsverhaeltnis As Decimal
+    Public Property Auslegungsverhaeltnis() As Decimal
+        Get
+            Return m_Auslegungsverhaeltnis
+        End Get
+        Set(ByVal value As Decimal)
+            m_Auslegungsverhaeltnis = value
+        End Set
+    End Property
+    Private m_AuslegungsverhaeltnisAutomatisch As Boolean
+    Public Property AuslegungsverhaeltnisAutomatisch() As Boolean
+        Get
+            Return m_AuslegungsverhaeltnisAutomatisch
+        End Get
+        Set(ByVal value As Boolean)
+            m_AuslegungsverhaeltnisAutomatisch = value
+        End Set
+    End Property
+    Private m_EinspeisebegrenzungAktiv As Boolean
+    Public Property EinspeisebegrenzungAktiv() As Boolean
+        Get
+            Return m_EinspeisebegrenzungAktiv
+        End Get
+        Set(ByVal value As Boolean)
+            m_EinspeisebegrenzungAktiv = value
+        End Set
+    End Property
+    Private m_Einspeisebegrenzung_Prozent As Decimal
+    Public Property Einspeisebegrenzung_Prozent() As Decimal
+        Get
+            Return m_Einspeisebegrenzung_Prozent
+        End Get
+        Set(ByVal value As Decimal)
+            m_Einspeisebegrenzung_Prozent = value
+        End Set
+    End Property
+    Private m_Einspeisebegrenzung_kW As Decimal
+    Public Property Einspeisebegrenzung_kW() As Decimal
+        Get
+            Return m_Einspeisebegrenzung_kW
+        End Get
+        Set(ByVal value As Decimal)
+            m_Einspeisebegrenzung_kW = value
         End Set
     End Property
     Public Property Preiskalkulation_Summe() As Decimal

@@ -13,6 +13,7 @@ Namespace Galnelio.Auslegung
         Public Property Wechselrichter As Global.PVscout.Artikel.Wechselrichter
         Public Property ArrAnschlussklemmen As Galnelio.Auslegung.Anschlussklemme.DataList
         Public Property PVModul As Galnelio.Artikel.PVModul
+        Public Property Verkabelung As Galnelio.Auslegung.Verkabelung.Data
         Public Property EnergieErtrag_kWh As Double
         Public Property EnergieErtrag_Gedaempft_kWh As Double
         Public Property ErtragJahr_kWh As Decimal
@@ -23,6 +24,14 @@ Namespace Galnelio.Auslegung
         ''' <summary>True, wenn die Verschaltung über Modulverteiler läuft.</summary>
         Public Property Cabrio As Boolean
         Public Property VerschaltungsLeistungsfaktor_cosPhi As Decimal = 1D
+
+        ' Die Zubehörstufen zwischen Strängen und Wechselrichter, wie KonvertToVerschaltung sie setzt.
+        Public Property ModulverteilerStufe1 As Galnelio.Auslegung.Stufe.Modulverteiler
+        Public Property ModulverteilerStufe2 As Galnelio.Auslegung.Stufe.Modulverteiler
+        Public Property YStecker As Galnelio.Auslegung.Stufe.YStecker
+        Public Property AdapterStufe As Galnelio.Auslegung.Stufe.Adapter
+        Public Property DCFreischalterStufe As Galnelio.Auslegung.Stufe.Freischalter
+        Public Property Reduzierungskasten As Galnelio.Auslegung.Stufe.Reduzierer
 
         ''' <summary>
         ''' Die Anschlussklemmen unter dem Namen, unter dem KonvertToVerschaltung sie setzt.

@@ -9,6 +9,9 @@ Namespace Galnelio.PVscout
 
     Public Class PrintRangeFotos
         Inherits Galnelio.Druck.PrintRange
+
+        ''' <summary>Textschlüssel der Überschrift der Fotoseiten.</summary>
+        Private Const FRAGE_PRINT_TITEL As String = "FRAGE_PRINT_TITEL"
         Private m_Seite1 As Boolean
         Private m_ScharzWeiß As Boolean
         Private m_Seite2 As Boolean
@@ -256,7 +259,7 @@ Namespace Galnelio.PVscout
                         p_printingArea.Y += 5
                         ' Unlike page one, the limit here is the bottom of the engine's printing
                         ' area.
-                        If p_printingArea.Y + 60 > m_PrintEngine.PrintingArea.Bottom Then
+                        If p_printingArea.Y + 60 > PrintEngine.PrintingArea.Bottom Then
                             hatPlatz = False
                         End If
                     End If

@@ -77,6 +77,17 @@ Public Class PrintRangeMaterialliste
     ''' Starts the list again from the first item. The page is printed only when
     ''' m_SeiteMateriallisteVorgabe is set, because allow_Materialliste always returns True.
     ''' </summary>
+    ''' <summary>
+    ''' Die Materialliste der Stückliste, auf Wunsch mit Preisen; p_Vorgabe wählt die Seite, die
+    ''' nach reset() gedruckt wird.
+    ''' </summary>
+    Public Sub New(ByVal p_Vorgabe As Boolean, ByVal p_Artikelliste As Stueckliste.BillOfMaterials, ByVal p_printMitPreisen As Boolean)
+        m_SeiteMateriallisteVorgabe = p_Vorgabe
+        m_Artikelliste = p_Artikelliste
+        m_printMitPreisen = p_printMitPreisen
+        initFonts()
+    End Sub
+
     Public Overrides Sub reset()
 
         m_AktuellerArtikelIndex = 0
@@ -354,7 +365,7 @@ Public Class PrintRangeMaterialliste
         addSpaceSize = 0
         ' With PVscout20DruckDesign, the footer text moves down by 0.5 on every page except the
         ' first.
-        If PVscout20DruckDesign() = True AndAlso m_PrintEngine.getCurrentPageInRage() <> 1 Then
+        If PVscout20DruckDesign() = True AndAlso PrintEngine.getCurrentPageInRage() <> 1 Then
             addSpaceSize = 0.5
         End If
 

@@ -49,6 +49,43 @@ Namespace Galnelio.Auslegung.Kombination
             Return m_Speicher IsNot Nothing
         End Function
 
+        ' The storage and its shares under the names the design views read them by.
+        Public ReadOnly Property Akku As Galnelio.Artikel.PvSpeicher
+            Get
+                Return m_Speicher
+            End Get
+        End Property
+
+        Public ReadOnly Property AkkuAuslegung As Galnelio.Artikel.PvSpeicher
+            Get
+                Return m_Speicher
+            End Get
+        End Property
+
+        Public ReadOnly Property HasPvSpeicher As Boolean
+            Get
+                Return hatPvSpeicher()
+            End Get
+        End Property
+
+        Public Function hatSpeicher() As Boolean
+            Return hatPvSpeicher()
+        End Function
+
+        Public Property Eigenverbrauchsquote As Double
+            Get
+                Return Eigenverbrauchsanteil
+            End Get
+            Set(value As Double)
+                Eigenverbrauchsanteil = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Anteil des Verbrauchs, den die Anlage mit Speicher selbst deckt (0 bis 1).
+        ''' </summary>
+        Public Property Autarkiequote As Double
+
         Public Function getEigenverbrauchsanteil() As Double
             Return Eigenverbrauchsanteil
         End Function
@@ -81,6 +118,20 @@ Namespace Galnelio.Auslegung.Kombination
         Private Function getGewicht(ByVal p_Index As Integer, ByVal p_gruppiert As Boolean) As Integer
             If p_gruppiert Then Return getWieOft(p_Index)
             Return 1
+        End Function
+
+        ''' <summary>
+        ''' True, wenn eine gezählte Verschaltung einer späteren gleicht (wie in Galnelio.Kombination):
+        ''' nach dem Gruppieren bleibt es True, solange gleiche Einträge in der Liste stehen.
+        ''' </summary>
+        Public Function istGruppierbar() As Boolean
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungenWieOft(i) = 0 Then Continue For
+                For j As Integer = i + 1 To m_listVerschaltungen.Count - 1
+                    If gleicheVerschaltung(m_listVerschaltungen(i), m_listVerschaltungen(j)) Then Return True
+                Next
+            Next
+            Return False
         End Function
 
         Public Function isgruppiert() As Boolean
