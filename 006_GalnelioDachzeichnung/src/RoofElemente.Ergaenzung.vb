@@ -2050,7 +2050,8 @@ Partial Public Class RoofElemente
 
     ''' <summary>
     ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
-    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module, Schienen,
+    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module (mit ihren
+    ''' Generatoreinheiten), Schienen,
     ''' Dachobjekte, Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
     ''' toDatenDachzeichnung sie schreibt.
     ''' </summary>
@@ -2078,6 +2079,9 @@ Partial Public Class RoofElemente
         Me.LeseQuerlattungEin(p_DatenDachzeichnung)
         Me.LesePVModulFelderEin(p_DatenDachzeichnung)
         Me.LesePVModuleEin(p_DatenDachzeichnung)
+        If p_DatenDachzeichnung.ListePvGeneratorEinheiten IsNot Nothing Then
+            Me.PvGeneratorEinheiten = Me.LesePvGeneratorEinheitenEin(p_DatenDachzeichnung.ListePvGeneratorEinheiten, Me.ListePVModule)
+        End If
         Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
         Me.LeseSchienenEin(p_DatenDachzeichnung)
         Me.LeseDachobjekteEin(p_DatenDachzeichnung, False, False, False)
