@@ -87,10 +87,13 @@ Partial Public Class UserRoofComplete
     Public Property DachkonstruktionsTyp As Object
 
     ''' <summary>Die Dachneigung (Grad) aus den Daten der Zeichnung.</summary>
-    Public ReadOnly Property Dachneigung As Single
+    Public Property Dachneigung As Single
         Get
             Return Me.DatenZeichnung.DachNeigung_grad
         End Get
+        Set(ByVal value As Single)
+            Me.DatenZeichnung.DachNeigung_grad = CInt(value)
+        End Set
     End Property
 
     Public Sub Dachsicht_CalculateValues()
@@ -102,10 +105,13 @@ Partial Public Class UserRoofComplete
 
 
     ''' <summary>Die Gebaeudehoehe (mm) aus den Daten der Zeichnung.</summary>
-    Public ReadOnly Property Gebaeudehoehe As Single
+    Public Property Gebaeudehoehe As Single
         Get
             Return Me.DatenZeichnung.Gebaeudehoehe
         End Get
+        Set(ByVal value As Single)
+            Me.DatenZeichnung.Gebaeudehoehe = CInt(value)
+        End Set
     End Property
 
     Public Property GeneratorMontageGestell As Object
