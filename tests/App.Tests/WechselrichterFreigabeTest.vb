@@ -17,4 +17,18 @@ Public Class WechselrichterFreigabeTest
         Assert.False(ModPVscout.IstDiehlAkoR3M2DXBWechselrichter(Nothing))
     End Sub
 
+    ''' <summary>
+    ''' Die Mehrtracker-Gruppe (PVscout ModPVscout.6) prüft die Bezeichnung des Wechselrichters, nicht seine Nummer.
+    ''' </summary>
+    <Fact>
+    Public Sub Gruppe_nach_Bezeichnung()
+        Dim wr As New PVscout.Artikel.Wechselrichter()
+        wr.Bezeichnung = Global.My.Resources.Resources.c_Sputnik_MT_1300
+        Assert.True(ModPVscout.IstSputnikMTWechselrichter(wr))
+
+        wr.Artikelnummer = wr.Bezeichnung
+        wr.Bezeichnung = "anders"
+        Assert.False(ModPVscout.IstSputnikMTWechselrichter(wr))
+    End Sub
+
 End Class

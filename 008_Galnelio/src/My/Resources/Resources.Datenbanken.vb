@@ -5,7 +5,8 @@ Namespace My.Resources
 
     ''' <summary>
     ''' Die Einträge, die die Artikeldatenbanken (ModDatenbank*: Export-Kopfzeilen mit ihrem Trennzeichen,
-    ''' Dateinamen, Hersteller, Material und Schienentypen der Artikel) und ModPVscout lesen.
+    ''' Dateinamen, Hersteller, Material und Schienentypen der Artikel) und ModPVscout lesen (dort auch die
+    ''' Wechselrichterbezeichnungen c_Sputnik_*, gegen die die Wechselrichtergruppen prüfen).
     ''' </summary>
     Partial Friend Module Resources
 
@@ -432,6 +433,138 @@ Namespace My.Resources
         Friend ReadOnly Property dachzeichnung_verschaltung_pv_ohne_speicher_ist_maximal_dc() As String
             Get
                 Return ResourceManager.GetString("dachzeichnung_verschaltung_pv_ohne_speicher_ist_maximal_dc", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Banking_1500() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Banking_1500", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Compact_2600() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Compact_2600", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1100() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1100", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1100_411() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1100_411", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1100_480() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1100_480", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1100_681() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1100_681", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1300() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1300", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1400() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1400", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1600() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1600", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_MT_1800_1000() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_MT_1800_1000", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Master_SPMC_2000() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Master_SPMC_2000", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_10002_HV_2172() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_10002_HV_2172", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_1000_5() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_1000_5", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_1000_5_AKO_R3() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_1000_5_AKO_R3", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_1000_5_R3() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_1000_5_R3", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_1000_5_delta() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_1000_5_delta", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_1000_5_delta_R3() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_1000_5_delta_R3", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_15002_HV_UL1741() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_15002_HV_UL1741", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_2170_HV_2172() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_2170_HV_2172", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_5501_HV_2172() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_5501_HV_2172", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_6000TL() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_6000TL", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property c_Sputnik_Solar_8302_HV_2172() As String
+            Get
+                Return ResourceManager.GetString("c_Sputnik_Solar_8302_HV_2172", resourceCulture)
             End Get
         End Property
 
