@@ -220,6 +220,16 @@ Partial Public Module ModPVscout
         Return True
 
     End Function
+
+    ''' <summary>
+    ''' Prüfung auf Y-Stecker der Verschaltung (YST), nach derselben Regel wie freischalterExist.
+    ''' </summary>
+    ''' <param name="p_Verschaltung">Verschaltung</param>
+    Private Function ystExist(ByVal p_Verschaltung As Object) As Boolean
+        If p_Verschaltung Is Nothing Then Return False
+        Return freischalterExist(p_Verschaltung.YST)
+
+    End Function
 #End Region
 
 End Module
