@@ -104,8 +104,7 @@ Partial Public Module ModPVscout
     End Sub
 
     ''' <summary>
-    ''' The main window (g_dlgMain) and the open project (g_projekt) under the names the module's
-    ''' parts read them by.
+    ''' The main window (g_dlgMain) under the names the module's parts read it by.
     ''' </summary>
     Friend Function getFrmMain() As FrmMain
         Return g_dlgMain
@@ -113,10 +112,6 @@ Partial Public Module ModPVscout
 
     Private Function getDlgMainWithinModule() As FrmMain
         Return g_dlgMain
-    End Function
-
-    Private Function getProjekt() As Projekt
-        Return g_projekt
     End Function
 
     ''' <summary>
