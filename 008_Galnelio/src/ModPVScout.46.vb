@@ -139,6 +139,17 @@ Partial Public Module ModPVscout
 
 
     ''' <summary>
+    ''' Whether a combination (Kombination.Data) of the comparers below has a PV storage, and which.
+    ''' </summary>
+    Private Function hatPvSpeicher(ByVal p_Kombination As Object) As Boolean
+        Return DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).hatPvSpeicher()
+    End Function
+
+    Private Function getPvSpeicher(ByVal p_Kombination As Object) As Galnelio.Artikel.PvSpeicher
+        Return DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).getSpeicher()
+    End Function
+
+    ''' <summary>
     ''' Combinations with a PV storage rank before those without. When both have one, or neither has
     ''' one, the performance ratio comparison decides.
     ''' </summary>
