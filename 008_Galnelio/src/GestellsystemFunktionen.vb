@@ -20,9 +20,9 @@ Partial Module GestellsystemFunktionen
     ''' <param name="schonVerwendeteIDs"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function streckenSetzenY(ByVal PvModule As List(Of Dachzeichnung.Controls.PVModul), ByVal posY_cm As Double, ByVal oben As Boolean, ByRef schonVerwendeteIDs As List(Of Integer)) As List(Of Strecke)
+    Public Function streckenSetzenY(ByVal PvModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal posY_cm As Double, ByVal oben As Boolean, ByRef schonVerwendeteIDs As List(Of Integer)) As List(Of Strecke)
         Dim liste As New List(Of Strecke)
-        Dim modulListe As New List(Of Dachzeichnung.Controls.PVModul)
+        Dim modulListe As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         For Each p In PvModule
             ' Only modules with no neighbour on the requested side are candidates. Their vertical
             ' extent must reach posY_cm with 10 cm slack at the top: for posY_cm = 50, a module
@@ -50,7 +50,7 @@ Partial Module GestellsystemFunktionen
             ' Only the first right neighbour that is itself a candidate widens the span. A module
             ' at 0–100 with a candidate neighbour at 100–200 gives Strecke(0, 200). Longer rows
             ' yield overlapping pieces that bildeStrecken combines.
-            For Each pv In m.RechteNachbarn
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In m.RechteNachbarn
                 If modulListe.Contains(pv) Then
                     bis = pv.Right_cm
                     Exit For
@@ -74,9 +74,9 @@ Partial Module GestellsystemFunktionen
     ''' <param name="schonVerwendeteIDs"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function streckenSetzenX(ByVal PvModule As List(Of Dachzeichnung.Controls.PVModul), ByVal posX_cm As Double, ByVal links As Boolean, ByRef schonVerwendeteIDs As List(Of Integer)) As List(Of Strecke)
+    Public Function streckenSetzenX(ByVal PvModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal posX_cm As Double, ByVal links As Boolean, ByRef schonVerwendeteIDs As List(Of Integer)) As List(Of Strecke)
         Dim liste As New List(Of Strecke)
-        Dim modulListe As New List(Of Dachzeichnung.Controls.PVModul)
+        Dim modulListe As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         ' This mirrors streckenSetzenY with the axes swapped. Candidates must span posX_cm with 10
         ' cm slack on the left, and spans run top to bottom, widened by the first lower neighbour
         ' that is a candidate.
@@ -98,7 +98,7 @@ Partial Module GestellsystemFunktionen
             schonVerwendeteIDs.Add(m.ID)
             Dim von As Double = m.Top_cm
             Dim bis As Double = m.Bottom_cm
-            For Each pv In m.UntereNachbarn
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In m.UntereNachbarn
                 If modulListe.Contains(pv) Then
                     bis = pv.Bottom_cm
                     Exit For
@@ -244,7 +244,7 @@ Partial Module GestellsystemFunktionen
                         ' Box im Randbereich
                         If p_imRandbereich Then
                             'weiter links als der rechteste Randbereich   und   weiter rechts als der linke Randbereich
-                            If Math.Abs(bfp.Left_cm - CType(RoofElemente, Dachzeichnung.RoofElemente).RoofLeft_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (bfp.Bottom_cm - CType(RoofElemente, Dachzeichnung.RoofElemente).RoofTop_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Dachzeichnung.RoofElemente).RoofBottom_mm / 10 - bfp.Bottom_cm) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Dachzeichnung.RoofElemente).Roofright_mm / 10 - bfp.Right_cm) / 100 <= getBreiteRandbereichVertikal_m Then
+                            If Math.Abs(bfp.Left_cm - CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofLeft_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (bfp.Bottom_cm - CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofTop_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofBottom_mm / 10 - bfp.Bottom_cm) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).Roofright_mm / 10 - bfp.Right_cm) / 100 <= getBreiteRandbereichVertikal_m Then
                                 bfp.Selected = True
                             End If
                         Else
@@ -271,10 +271,10 @@ Partial Module GestellsystemFunktionen
                 For Each bfp In BefestigungsPunkte
                     ' Horizontal rafters are matched on their vertical extent, with the same
                     ' strict overlap rule as in the vertical case.
-                    If bfp.Bottom_cm > dk.get_top_cm(True) AndAlso bfp.Top_cm < dk.get_Bottom_cm(True) Then
+                    If bfp.Bottom_cm > dk.top_cm(True) AndAlso bfp.Top_cm < dk.Bottom_cm(True) Then
                         If p_imRandbereich Then
                             'weiter links als der rechteste Randbereich   und   weiter rechts als der linke Randbereich
-                            If Math.Abs(bfp.Left_cm - CType(RoofElemente, Dachzeichnung.RoofElemente).RoofLeft_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (bfp.Bottom_cm - CType(RoofElemente, Dachzeichnung.RoofElemente).RoofTop_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Dachzeichnung.RoofElemente).RoofBottom_mm / 10 - bfp.Bottom_cm) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Dachzeichnung.RoofElemente).Roofright_mm / 10 - bfp.Right_cm) / 100 <= getBreiteRandbereichVertikal_m Then
+                            If Math.Abs(bfp.Left_cm - CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofLeft_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (bfp.Bottom_cm - CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofTop_mm / 10) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RoofBottom_mm / 10 - bfp.Bottom_cm) / 100 <= getBreiteRandbereichVertikal_m OrElse (CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente).Roofright_mm / 10 - bfp.Right_cm) / 100 <= getBreiteRandbereichVertikal_m Then
                                 bfp.Selected = True
                             End If
                         Else
@@ -287,7 +287,7 @@ Partial Module GestellsystemFunktionen
             'Selektiere alle Befestigungspunkte, die auf der letzten Dachkonstruktion liegen
             dk = DachKonstruktionen(DachKonstruktionen.Count - 1)
             For Each bfp In BefestigungsPunkte
-                If bfp.Bottom_cm > dk.get_top_cm(True) AndAlso bfp.Top_cm < dk.get_Bottom_cm(True) Then
+                If bfp.Bottom_cm > dk.top_cm(True) AndAlso bfp.Top_cm < dk.Bottom_cm(True) Then
                     bfp.Selected = True
                 End If
             Next
