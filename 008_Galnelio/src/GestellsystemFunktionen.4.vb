@@ -28,13 +28,13 @@ Friend Module GestellsystemFunktionen
     ''' the caller.
     ''' </summary>
     Public Sub UeberkragungKoriegierenKreuzverbund(ByVal p_ListeModule As List(Of PVModul),
-                                                   p_Richtung, ByVal GrundtraegerSchienen As List(Of Rail), ByVal ModultraegerSchienen As List(Of Rail),
+                                                   p_Richtung As Object, ByVal GrundtraegerSchienen As List(Of Rail), ByVal ModultraegerSchienen As List(Of Rail),
                                                    ByVal GesamteDachkonstruktionAufDach As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion), ByVal ModulausrichtungHochkant As Boolean,
-                                                   ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion, ByVal Schienenbreite_m As Decimal,
+                                                   ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal ArtDerDachkonstruktion As Object, ByVal Schienenbreite_m As Decimal,
                                                    ByVal BreiteDachkonstruktion_m As Decimal,
-                                                   ByVal skalierungsFaktor As Single, ByVal RoofElemente, ByVal nachLinksVerlaengertePvms As List(Of PVModul),
+                                                   ByVal skalierungsFaktor As Single, ByVal RoofElemente As Object, ByVal nachLinksVerlaengertePvms As List(Of PVModul),
                                                    ByVal nachRechtsVerlaengertePvms As List(Of PVModul), ByVal nachUntenVerlaengertePvms As List(Of PVModul),
-                                                   ByVal nachObenVerlaengertePvms As List(Of PVModul), p_betroffenesModulfeld)
+                                                   ByVal nachObenVerlaengertePvms As List(Of PVModul), p_betroffenesModulfeld As Object)
 
 
         'zuerst ermitteln wie die Module angeordnet wurden
