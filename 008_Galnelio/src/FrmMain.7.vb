@@ -14,65 +14,65 @@ Partial Public Class FrmMain
     ''' commands are safe to invoke when another window or no window is active.
     ''' </summary>
     Private Sub menuDachzeichnungAnsichtSeite(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' The form and EventArgs.Empty are passed instead of the menu's sender and arguments.
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).ZoomDefault(Me, EventArgs.Empty)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ZoomDefault(Me, EventArgs.Empty)
         End If
     End Sub
 
     Private Sub menuDachzeichnungCut(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).cutUp()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).cutUp()
         End If
     End Sub
 
     Private Sub menuDachzeichnungCopy(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).copyModule()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).copyModule()
         End If
     End Sub
 
     Private Sub menuDachzeichnungPaste(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).pasteModule()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).pasteModule()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAddLaengs(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleLaengs()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleLaengs()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAddQuer(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleQuer()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleQuer()
         End If
     End Sub
 
     Private Sub menuDachzeichnungHistoryPre(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' Undo and redo get the menu's own sender and arguments passed through.
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).HistoryPre(sender, e)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).HistoryPre(sender, e)
         End If
     End Sub
 
     Private Sub menuDachzeichnungHistoryBack(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).HistoryBack(sender, e)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).HistoryBack(sender, e)
         End If
     End Sub
 
     Private Sub menuDachzeichnungZoomIn(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' Zooming goes to the inner roof drawing, not to the child window itself.
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.ZoomIn(Me, EventArgs.Empty)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.ZoomIn(Me, EventArgs.Empty)
         End If
     End Sub
 
     Private Sub menuDachzeichnungZoomOut(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomOut(Me, EventArgs.Empty)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomOut(Me, EventArgs.Empty)
         End If
     End Sub
 
@@ -96,12 +96,12 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub LoescheSchatten(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim objRoof As UserRoofComplete
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            objRoof = CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung
-        ElseIf Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.Auslegung.UserStrangverschaltung Then
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            objRoof = CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung
+        ElseIf Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.Auslegung.UserStrangverschaltung Then
             ' From a string wiring view, the roof is reached through the layout's inverter, its
             ' string circuit and that circuit's module area.
-            objRoof = CType(Me.ActiveMdiChild, GUI.Auslegung.UserStrangverschaltung).ActiveAuslegung.objWechselrichter.objParentStrSchaltung.ObjParentModuleArea
+            objRoof = CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung).ActiveAuslegung.objWechselrichter.objParentStrSchaltung.ObjParentModuleArea
         Else
             objRoof = Nothing
         End If
@@ -120,9 +120,9 @@ Partial Public Class FrmMain
         ' or that layout's type is not "BackValue". Short-circuiting keeps a missing layout from
         ' being read. From a string wiring view the results are cleared but the wiring is never
         ' rebuilt.
-        If TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung AndAlso _
-            (CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung Is Nothing OrElse _
-             Not CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung.ObjWechselrichter.Strangverschaltung.Auslegungsart = "BackValue") Then
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung AndAlso _
+            (CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung Is Nothing OrElse _
+             Not CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung.ObjWechselrichter.Strangverschaltung.Auslegungsart = "BackValue") Then
             ' A wait cursor is shown while the wiring is rebuilt and reset to the default
             ' afterwards.
             Me.Cursor = Cursors.WaitCursor
@@ -137,56 +137,56 @@ Partial Public Class FrmMain
     ''' to handle.
     ''' </summary>
     Private Sub menuDachzeichnungModulAnbauenLinks(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleLinks(p_anZahlAnzubauenderModule)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleLinks(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenRechts(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleRechts(p_anZahlAnzubauenderModule)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleRechts(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenUnten(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModulUnten(p_anZahlAnzubauenderModule)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModulUnten(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenOben(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).addModuleOben(p_anZahlAnzubauenderModule)
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleOben(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenLinks(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulLinks()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulLinks()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenRechts(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulRechts()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulRechts()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenUnten(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulUnten()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulUnten()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenOben(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).verschiebeModulOben()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulOben()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulDelete(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Me.ActiveMdiChild Is Nothing AndAlso TypeOf Me.ActiveMdiChild Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.ActiveMdiChild, GUI.PVGenerator.UserDachZeichnung).lschModule()
+        If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).lschModule()
         End If
     End Sub
 End Class

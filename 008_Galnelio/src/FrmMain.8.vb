@@ -77,40 +77,40 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub menuDachzeichnungModulSelect(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             ' The TypeOf check above ensures TryCast returns a roof drawing here, never Nothing,
             ' so no null check is needed before the call.
-            Dim Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dim Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.ModulSelect()
         End If
 
     End Sub
 
     Private Sub menuDachzeichnungRasterEinblenden(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             Dim Dach As UserDachZeichnung
-            Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.RasterEinblenden()
         End If
     End Sub
 
     Private Sub menuDachzeichnungRasterAusblenden(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             Dim Dach As UserDachZeichnung
-            Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.RasterAusblenden()
         End If
     End Sub
 
     Private Sub menuDachzeichnungProperties(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
 
             Dim Dach As UserDachZeichnung
-            Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.Properties()
         End If
     End Sub
@@ -120,10 +120,10 @@ Partial Public Class FrmMain
     ''' roof drawing.
     ''' </summary>
     Private Sub menuDachzeichnungStatik(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             Dim Dach As UserDachZeichnung
-            Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.Statik()
         End If
     End Sub
@@ -134,10 +134,10 @@ Partial Public Class FrmMain
     Private Sub menuDachzeichnungZiegelRaster(ByVal sender As Object, ByVal e As System.EventArgs, ByRef r_RasterWirdAngezeigt As Boolean)
         ' When no roof drawing is active, r_RasterWirdAngezeigt keeps the value the caller passed
         ' in.
-        If ActiveMdiChild Is Nothing Then Exit Sub
-        If TypeOf ActiveMdiChild Is UserDachZeichnung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement Is Nothing Then Exit Sub
+        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             Dim Dach As UserDachZeichnung
-            Dach = TryCast(ActiveMdiChild, UserDachZeichnung)
+            Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
             Dach.ZiegelRaster(r_RasterWirdAngezeigt)
         End If
     End Sub
