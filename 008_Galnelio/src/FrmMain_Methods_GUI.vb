@@ -197,8 +197,8 @@ Partial Public Class FrmMain
 
 		' Every toolbar handler does nothing unless the active editor is a UserStrangverschaltung.
 		' After the TypeOf check the TryCast cannot give Nothing.
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
-			setDachModus(TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Stringplanung)
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
+			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Stringplanung)
 		End If
 
 	End Sub
@@ -209,8 +209,8 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub Kabelansicht(ByVal sender As Object, ByVal e As EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
-			setDachModus(TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Kabelzeichnung)
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
+			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Kabelzeichnung)
 		End If
 
 	End Sub
@@ -241,9 +241,9 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub strangverschaltungAuslegungLinks(ByVal sender As Object, ByVal e As System.EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
-			Dim ustrang As UserStrangverschaltung = TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung)
+			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
 			' The panel shift is passed to the editor with the original sender and args, so the
 			' editor sees the toolbar as the source.
 			ustrang.am_verschiebePanelsLinks(sender, e)
@@ -260,9 +260,9 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub strangverschaltungAuslegungRechts(ByVal sender As Object, ByVal e As System.EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
-			Dim ustrang As UserStrangverschaltung = TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung)
+			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
 			ustrang.am_verschiebePanelsRechts(sender, e)
 
 		End If
@@ -277,9 +277,9 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub strangverschaltungAuslegungOben(ByVal sender As Object, ByVal e As System.EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
-			Dim ustrang As UserStrangverschaltung = TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung)
+			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
 			ustrang.am_verschiebePanelsHoch(sender, e)
 
 		End If
@@ -295,9 +295,9 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub strangverschaltungAuslegungUnten(ByVal sender As Object, ByVal e As System.EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
-			Dim ustrang As UserStrangverschaltung = TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung)
+			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
 			ustrang.am_verschiebePanelsRunter(sender, e)
 
 		End If
@@ -313,10 +313,10 @@ Partial Public Class FrmMain
 	''' <remarks></remarks>
 	Public Sub strangverschaltungZoomIn(ByVal sender As Object, ByVal e As System.EventArgs)
 
-		If Me.editorVerwaltung.getAktuellesEditorFenster() IsNot Nothing AndAlso TypeOf Me.editorVerwaltung.getAktuellesEditorFenster() Is UserStrangverschaltung Then
+		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
 			' Zooming acts on the string view drawing inside the editor, not on the editor itself.
-			TryCast(Me.editorVerwaltung.getAktuellesEditorFenster(), UserStrangverschaltung).pvMidiStringansicht _
+			TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht _
 			  .zoomKB(sender, e)
 
 		End If
