@@ -225,13 +225,13 @@ Partial Public Class FrmMain
         RaiseEvent eventSelectedModulChanged(sender, p_RoofElemente)
 
         ' The menu is only touched when it exists. Without it the selection notice still goes out.
-        If Not Me.menuUserMainFrame.menuUserDachzeichnung Is Nothing Then
+        If Not Me.navUserMainFrameUserContainer.menuUserDachzeichnung Is Nothing Then
 
             ' Any positive count enables the roof drawing menu, and zero disables it.
             If p_AnzahlSelectedPVModule > 0 Then
-                Me.menuUserMainFrame.menuUserDachzeichnung.Enabled = True
+                Me.navUserMainFrameUserContainer.menuUserDachzeichnung.Enabled = True
             Else
-                Me.menuUserMainFrame.menuUserDachzeichnung.Enabled = False
+                Me.navUserMainFrameUserContainer.menuUserDachzeichnung.Enabled = False
             End If
 
         End If
@@ -333,9 +333,9 @@ Partial Public Class FrmMain
     ''' <remarks></remarks>
     Private Sub IShadyAnzahlChanged_Dachzeichnung(ByVal p_AnzahlIShady As Integer)
         ' Without the menu the count is ignored.
-        If Not Me.menuUserMainFrame.menuUserDachzeichnung Is Nothing Then
+        If Not Me.navUserMainFrameUserContainer.menuUserDachzeichnung Is Nothing Then
             ' The shading option is enabled for one or more objects and disabled for zero.
-            Me.menuUserMainFrame.menuUserDachzeichnung.IShadyEnabled = p_AnzahlIShady > 0
+            Me.navUserMainFrameUserContainer.menuUserDachzeichnung.IShadyEnabled = p_AnzahlIShady > 0
         End If
     End Sub
 
