@@ -95,6 +95,7 @@ Partial Public Class FrmMain
         Me.mIEinstellungenSepLanguage = New System.Windows.Forms.ToolStripSeparator()
         Me.mIEinstellungenLanguage = New Galnelio.Controls.Menue.ToolStripMenuItemLanguageEntry()
         Me.mIEinstellungenLanguage.Name = "mIEinstellungenLanguage"
+        AddHandler Me.mIEinstellungenLanguage.LanguageChanged, AddressOf LanguageChanged
 
         Me.mIHilfe = neuerHauptmenuePunkt("mIHilfe")
         Me.mIHilfeHandbuch = neuerMenuePunkt("mIHilfeHandbuch")
