@@ -40,7 +40,7 @@ Partial Module ModPVscout
     ''' gives 0.5. NaN or infinity returns NaN.
     ''' </summary>
     Friend Function GetCosine(ByVal angle As Double) As Double
-        Return Math.Cos(angle)
+        Return System.Math.Cos(angle)
     End Function
 
     Friend Function GetAnwenderdaten(ByVal project As Object) As Object
