@@ -26,10 +26,10 @@ Partial Public Class FrmMain
         ' The TypeOf check guarantees that the TryCast below never yields Nothing, so ZoomOut is
         ' called only when the active child toolbar is a UserStrangverschaltung; for any other
         ' child the click is ignored.
-        If ChildToolStrip(Me.Handle) IsNot Nothing AndAlso TypeOf ChildToolStrip(Me.Handle) Is GUI.Auslegung.UserStrangverschaltung Then
+        If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.Auslegung.UserStrangverschaltung Then
 
             Dim auslegung As GUI.Auslegung.UserStrangverschaltung
-            auslegung = TryCast(ChildToolStrip(Me.Handle), GUI.Auslegung.UserStrangverschaltung)
+            auslegung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung)
 
             auslegung.ZoomOut(sender, e)
 
@@ -40,10 +40,10 @@ Partial Public Class FrmMain
     Public Sub strangverschaltungZurueck(sender As Object, e As System.EventArgs)
         'not implemented at now
 
-        If ChildToolStrip(Me.Handle) IsNot Nothing Then
+        If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing Then
 
             Dim auslegung As GUI.Auslegung.UserStrangverschaltung
-            auslegung = TryCast(ChildToolStrip(Me.Handle), GUI.Auslegung.UserStrangverschaltung)
+            auslegung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung)
 
 
         End If
@@ -53,10 +53,10 @@ Partial Public Class FrmMain
     Public Sub strangverschaltungVorwaerts(sender As Object, e As System.EventArgs)
         'not implemented at now
 
-        If ChildToolStrip(Me.Handle) IsNot Nothing Then
+        If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing Then
 
             Dim auslegung As GUI.Auslegung.UserStrangverschaltung
-            auslegung = TryCast(ChildToolStrip(Me.Handle), GUI.Auslegung.UserStrangverschaltung)
+            auslegung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung)
 
 
         End If
