@@ -171,6 +171,21 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' The program redraws the roof's background (after showing shadows) with UpdateBackground:
+    ' the picture lands on the background layer.
+    <Fact>
+    Public Sub Hintergrund_Zeichnen()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.UpdateBackground()
+            Assert.NotNull(dach.RoofElemente1.BackgroundPicture.Image)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
