@@ -79,6 +79,21 @@ Namespace Galnelio.Statik
             Me.Kragarm2_m = p_Kragarm2_m
         End Sub
 
+        ''' <summary>
+        ''' Konstruktor für die Deserialisierung
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' liest die Werttabelle aus dem CSV-Text (siehe einlesen)
+        ''' </summary>
+        Public Sub New(ByVal p_Reader As System.IO.StringReader)
+            MyBase.New()
+            Me.Werte = einlesen(p_Reader)
+        End Sub
+
         Public Function einlesen(ByVal p_Reader As System.IO.StringReader) As IDictionary(Of Decimal, IDictionary(Of Decimal, IDictionary(Of Decimal, IDictionary(Of Decimal, Decimal))))
             Dim n_Werte As New Dictionary(Of Decimal, IDictionary(Of Decimal, IDictionary(Of Decimal, IDictionary(Of Decimal, Decimal))))
             Dim n_Zeile() As String

@@ -157,6 +157,19 @@ Partial Public Class Klemmsystem
     End Sub
 
     ''' <summary>
+    ''' Legt ein Klemmsystem mit allen Werten an, in der Reihenfolge der Eigenschaften.
+    ''' Die Artikelnummern (Vierkantmutter, Sperrkantring, Sicherheitshaken) und die Inbusschraube führt dieses Klemmsystem nicht.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_NameResourceStreamIcon As String, ByVal p_SpaltZwischenDenModulen_mm As Single, ByVal p_RahmenArt As Galnelio.Typ.PVModulrahmen,
+                   ByVal p_ArtikelNummerVierkantmutterM8 As String, ByVal p_ArtikelNummerSperrkantring8 As String, ByVal p_InbusschraubeM8Noetig As Boolean,
+                   ByVal p_ArtikelNummerSicherheitsHakenMitte As String, ByVal p_ArtikelNummerSicherheitsHakenEndeLinks As String, ByVal p_ArtikelNummerSicherheitsHakenEndeRechts As String)
+        Me.m_TextKey = p_TextKey
+        Me.m_NameResourceStreamIcon = p_NameResourceStreamIcon
+        Me.m_SpaltZwischenDenModulen_mm = p_SpaltZwischenDenModulen_mm
+        Me.m_RahmenArt = p_RahmenArt
+    End Sub
+
+    ''' <summary>
     ''' The frame type is copied as well, so the copy shares no object with the original. Any
     ''' failure is logged and yields Nothing.
     ''' </summary>

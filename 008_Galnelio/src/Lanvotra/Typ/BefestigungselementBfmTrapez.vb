@@ -48,6 +48,12 @@ Partial Public Class BefestigungselementBfmTrapez
 
     Public Sub New()
     End Sub
+
+    Public Sub New(ByVal p_Artikelnummer As String, ByVal p_TextKey As String)
+        Me.New()
+        Me.m_Artikelnummer = p_Artikelnummer
+        Me.m_TextKey = p_TextKey
+    End Sub
 #End Region
 
 #Region "IXmlSerializable"

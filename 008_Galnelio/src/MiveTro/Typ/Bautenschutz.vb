@@ -24,6 +24,12 @@ Namespace MiveTro.Typ
             Me.Artikelnummer = String.Empty
         End Sub
 
+        Public Sub New(ByVal p_TextKey As String, ByVal p_Artikelnummer As String)
+            Me.New()
+            Me.m_TextKey = p_TextKey
+            Me.m_Artikelnummer = p_Artikelnummer
+        End Sub
+
         Public Function Copy() As Bautenschutz
             Try
 

@@ -102,6 +102,12 @@ Namespace Obrotor.Typ
             Me.Artikelnummer = dummy
         End Sub
 
+        Public Sub New(ByVal p_Artikelnummer As String, ByVal p_TextKey As String)
+            Me.New()
+            Me.m_Artikelnummer = p_Artikelnummer
+            Me.m_TextKey = p_TextKey
+        End Sub
+
 
         Function Copy() As Bautenschutz
             Try

@@ -94,6 +94,12 @@ Partial Public Class BefestigungselementBfmTrapez
         Me.m_TextKey = String.Empty
         Me.m_Artikelnummer = String.Empty
     End Sub
+
+    Public Sub New(ByVal p_TextKey As String, ByVal p_Artikelnummer As String)
+        Me.New()
+        Me.m_TextKey = p_TextKey
+        Me.m_Artikelnummer = p_Artikelnummer
+    End Sub
 #End Region
 
 #Region "Copy"

@@ -55,15 +55,15 @@ Partial Public Class Schienentyp
     ''' Werden nur bei Basisschienen genutzt
     ''' </summary>
     ''' <remarks></remarks>
-    Public Property Arten As System.Collections.Generic.List(Of Obrotor.Typ.Profilart)
+    Public Property Arten As System.Collections.Generic.List(Of Galnelio.Typ.Profilart)
         Get
             Return m_Arten
         End Get
-        Set(value As System.Collections.Generic.List(Of Obrotor.Typ.Profilart))
+        Set(value As System.Collections.Generic.List(Of Galnelio.Typ.Profilart))
             m_Arten = value
         End Set
     End Property
-    Private m_Arten As System.Collections.Generic.List(Of Obrotor.Typ.Profilart)
+    Private m_Arten As System.Collections.Generic.List(Of Galnelio.Typ.Profilart)
     ''' <summary>
     ''' Name in der GUI (Neu: IArtikelText)
     ''' </summary>
@@ -141,6 +141,26 @@ Partial Public Class Schienentyp
 
     End Sub
 
+    ''' <summary>
+    ''' Konstruktor für die Deserialisierung
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Kopierkonstruktor (Clone)
+    ''' </summary>
+    Public Sub New(ByVal p_Schienentyp As Schienentyp)
+        MyBase.New()
+        Me.m_StatikWerteTabelle = p_Schienentyp.m_StatikWerteTabelle
+        If Not p_Schienentyp.m_Arten Is Nothing Then Me.m_Arten = New System.Collections.Generic.List(Of Galnelio.Typ.Profilart)(p_Schienentyp.m_Arten)
+        Me.m_Name = p_Schienentyp.m_Name
+        Me.m_Kabelkanal = p_Schienentyp.m_Kabelkanal
+        Me.m_Bezeichnung = p_Schienentyp.m_Bezeichnung
+        Me.m_NameResourceStreamIcon = p_Schienentyp.m_NameResourceStreamIcon
+    End Sub
+
 #End Region
 
 #Region "Methoden"
@@ -149,7 +169,7 @@ Partial Public Class Schienentyp
         'Element
         Dim strElement As String = Nothing
         'falls ein Element ausgelesen werden soll
-        Dim Art As Obrotor.Typ.Profilart
+        Dim Art As Galnelio.Typ.Profilart
         '
         'Eigenschaften des Elements
         strElement = reader.LocalName
@@ -161,7 +181,7 @@ Partial Public Class Schienentyp
 
         ElseIf strElement = c_XML_ELEMENT_LISTE_ARTEN Then
             'Arten
-            Me.m_Arten = New System.Collections.Generic.List(Of Obrotor.Typ.Profilart)
+            Me.m_Arten = New System.Collections.Generic.List(Of Galnelio.Typ.Profilart)
             ' These two reads move past the Arten start tag so the loop starts at the first child.
             reader.Read()
             reader.Read()
@@ -169,7 +189,7 @@ Partial Public Class Schienentyp
             While reader.NodeType <> Xml.XmlNodeType.EndElement
                 If reader.LocalName = c_XML_ELEMENT_ART Then
                     'Art
-                    Art = System.Enum.Parse(GetType(Obrotor.Typ.Profilart), reader.ReadElementString())
+                    Art = System.Enum.Parse(GetType(Galnelio.Typ.Profilart), reader.ReadElementString())
                     Me.Arten.Add(Art)
                 ElseIf reader.LocalName.Equals(String.Empty) Then
                     reader.Read()
@@ -218,7 +238,7 @@ Partial Public Class Schienentyp
         'Arten
         If Me.Arten IsNot Nothing AndAlso Me.Arten.Count > 0 Then
             writer.WriteStartElement(c_XML_ELEMENT_LISTE_ARTEN)
-            For Each Art As Obrotor.Typ.Profilart In Me.Arten
+            For Each Art As Galnelio.Typ.Profilart In Me.Arten
                 ' Each kind is stored as its integer value, so renumbering Profilart members
                 ' changes what saved files mean.
                 writer.WriteElementString(c_XML_ELEMENT_ART, System.Xml.XmlConvert.ToString(CType(Art, Integer)))

@@ -258,6 +258,26 @@ Partial Public Class Schienentyp
     End Sub
 
     ''' <summary>
+    ''' Konstruktor für die Deserialisierung
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Kopierkonstruktor (Clone)
+    ''' </summary>
+    Public Sub New(ByVal p_Schienentyp As Schienentyp)
+        MyBase.New()
+        Me.m_StatikWerteTabelle = p_Schienentyp.m_StatikWerteTabelle
+        If Not p_Schienentyp.m_Arten Is Nothing Then Me.m_Arten = New List(Of Galnelio.Typ.Profilart)(p_Schienentyp.m_Arten)
+        Me.m_Name = p_Schienentyp.m_Name
+        Me.m_Kabelkanal = p_Schienentyp.m_Kabelkanal
+        Me.m_Bezeichnung = p_Schienentyp.m_Bezeichnung
+        Me.m_NameResourceStreamIcon = p_Schienentyp.m_NameResourceStreamIcon
+    End Sub
+
+    ''' <summary>
     ''' Gibt zurück, ob es die Schiene auch als ProSchienen gibt.
     ''' </summary>
     ''' <returns>True, falls es die ProSchieniere gibt.</returns>

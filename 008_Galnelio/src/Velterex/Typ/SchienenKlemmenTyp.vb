@@ -117,6 +117,12 @@ Namespace Velterex.Typ
             m_ValueVelterexDll = 0
         End Sub
 
+        Public Sub New(ByVal p_TextKey As String, ByVal p_ValueVelterexDll As Integer)
+            Me.New()
+            Me.m_TextKey = p_TextKey
+            Me.m_ValueVelterexDll = p_ValueVelterexDll
+        End Sub
+
         ''' <summary>
         ''' erzeugt eine Kopie von dieser Schiene
         ''' </summary>

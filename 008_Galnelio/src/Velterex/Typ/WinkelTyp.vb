@@ -97,6 +97,12 @@ Namespace Velterex.Typ
             Me.m_ValueVelterexDll = 0
             Me.m_TextKey = String.Empty
         End Sub
+
+        Public Sub New(ByVal p_TextKey As String, ByVal p_ValueVelterexDll As Integer)
+            Me.New()
+            Me.m_TextKey = p_TextKey
+            Me.m_ValueVelterexDll = p_ValueVelterexDll
+        End Sub
         Public Function Copy() As WinkelTyp
             Try
                 Dim angle As New WinkelTyp

@@ -66,6 +66,16 @@ Namespace elmenia.Typ
         m_RahmenArt = Galnelio.Typ.PVModulrahmen.UNBEKANNT
     End Sub
 
+    ''' <summary>
+    ''' Legt ein Klemmsystem mit allen Werten an, in der Reihenfolge der Eigenschaften.
+    ''' </summary>
+    Public Sub New(ByVal p_TextKey As String, ByVal p_NameResourceStreamIcon As String, ByVal p_SpaltZwischenDenModulen_mm As Single, ByVal p_RahmenArt As Galnelio.Typ.PVModulrahmen)
+        Me.m_TextKey = p_TextKey
+        Me.m_NameResourceStreamIcon = p_NameResourceStreamIcon
+        Me.m_SpaltZwischenDenModulen_mm = p_SpaltZwischenDenModulen_mm
+        Me.m_RahmenArt = p_RahmenArt
+    End Sub
+
 #End Region
 
 #Region " Funktionen "

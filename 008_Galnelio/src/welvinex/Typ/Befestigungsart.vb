@@ -111,6 +111,11 @@ Namespace welvinex.Typ
             Me.m_TextKey = String.Empty
         End Sub
 
+        Public Sub New(ByVal p_TextKey As String)
+            Me.New()
+            Me.m_TextKey = p_TextKey
+        End Sub
+
 
 #End Region
 
