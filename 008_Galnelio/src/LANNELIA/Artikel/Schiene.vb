@@ -150,6 +150,13 @@ Namespace LANNELIA.Artikel
 
         End Sub
 
+        ''' <summary>
+        ''' Kopierkonstruktor (Copy): die Artikeldaten und die Schienenwerte von p_Schiene
+        ''' </summary>
+        Public Sub New(ByVal p_Schiene As Schiene)
+            Me.New(p_Schiene, p_Schiene.m_IstStange, p_Schiene.m_SchienenLaenge_mm, p_Schiene.m_Schienentyp)
+        End Sub
+
         Shared Overloads Function Equals(ByVal objA As Schiene, _
                                ByVal objB As Schiene) As Boolean
             If (Galnelio.Artikel.Artikel.Equals(objA, objB)) Then

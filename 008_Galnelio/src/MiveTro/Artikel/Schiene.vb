@@ -88,6 +88,13 @@ Namespace MiveTro.Artikel
             Schienentyp = p_Schienentyp
         End Sub
 
+        ''' <summary>
+        ''' Kopierkonstruktor (Copy): die Artikeldaten und die Schienenwerte von p_Schiene
+        ''' </summary>
+        Public Sub New(ByVal p_Schiene As Schiene)
+            Me.New(p_Schiene, p_Schiene.m_IstStange, p_Schiene.m_SchienenLaenge_mm, p_Schiene.m_Schienentyp)
+        End Sub
+
 #End Region
 
 #Region "Implementing Interface ITraegerprofil"

@@ -27,6 +27,20 @@ Partial Public Class Schiene
     Private m_SchienenLaenge_mm As Double
     Private m_Schienentyp As Obrotor.Typ.Schienentyp
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Kopierkonstruktor (Copy): die Artikeldaten und die Schienenwerte von p_Schiene
+    ''' </summary>
+    Public Sub New(ByVal p_Schiene As Schiene)
+        MyBase.New(p_Schiene)
+        Me.m_IstStange = p_Schiene.m_IstStange
+        Me.m_SchienenLaenge_mm = p_Schiene.m_SchienenLaenge_mm
+        Me.m_Schienentyp = p_Schiene.m_Schienentyp
+    End Sub
+
     Public Function getTraegerprofillName() As String Implements PVscout.Interfaces.ITraegerprofil.getTraegerprofillName
         Return Me.getBeschreibung1()
     End Function

@@ -145,6 +145,13 @@ Partial Public Class Schiene
     End Sub
 
     ''' <summary>
+    ''' Kopierkonstruktor (Copy): die Artikeldaten und die Schienenwerte von p_Schiene
+    ''' </summary>
+    Public Sub New(ByVal p_Schiene As Schiene)
+        Me.New(p_Schiene, p_Schiene.m_IstStange, p_Schiene.m_SchienenLaenge_mm, p_Schiene.m_Schienentyp)
+    End Sub
+
+    ''' <summary>
     ''' Überprüft auf Gleichheit
     ''' </summary>
     ''' <param name="objA">Schiene A</param>

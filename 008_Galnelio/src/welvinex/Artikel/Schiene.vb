@@ -124,6 +124,13 @@ Partial Public Class Schiene
     End Sub
 
     ''' <summary>
+    ''' Kopierkonstruktor (Copy): die Artikeldaten und die Schienenwerte von p_Schiene
+    ''' </summary>
+    Public Sub New(ByVal p_Schiene As Schiene)
+        Me.New(p_Schiene, p_Schiene.m_IstStange, p_Schiene.m_SchienenLaenge_mm, p_Schiene.m_Schienentyp)
+    End Sub
+
+    ''' <summary>
     ''' Base article fields are compared first, then stick flag, length and rail type.
     ''' </summary>
     Public Overloads Shared Function Equals(ByVal objA As Schiene, ByVal objB As Schiene) As Boolean
