@@ -1,7 +1,7 @@
 Imports System.Xml
 Imports Galnelio.Typ
 
-Namespace WelroNo.Artikel
+Namespace PVscout.Artikel
 
     Public Class Klemme
         Inherits Galnelio.Artikel.Artikel

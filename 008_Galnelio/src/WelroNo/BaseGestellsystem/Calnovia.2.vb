@@ -1,7 +1,7 @@
 Imports Calnovia.Artikel
 Imports Galnelio.Artikel
 
-Namespace WelroNo.BaseGestellsystem
+Namespace PVscout.BaseGestellsystem
 Partial Public Class Calnovia
     Inherits Global.WelroNo.Dachzeichnung.BaseGestellsystem
 

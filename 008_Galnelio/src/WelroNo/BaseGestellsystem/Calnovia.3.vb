@@ -4,7 +4,7 @@ Imports Galnelio
 Imports Galnelio.Helper.Math
 Imports Galnelio.CAD.Operator
 
-Namespace WelroNo.BaseGestellsystem
+Namespace PVscout.BaseGestellsystem
     Partial Public Class Calnovia
         Inherits WelroNo.Dachzeichnung.BaseGestellsystem
 

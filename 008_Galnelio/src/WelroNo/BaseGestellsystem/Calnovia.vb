@@ -10,7 +10,7 @@ Imports Galnelio.Sqm
 Imports Velterex.dto
 Imports WelroNo.Dachzeichnung
 
-Namespace WelroNo.BaseGestellsystem
+Namespace PVscout.BaseGestellsystem
 
     Partial Public Class Calnovia
         Inherits WelroNo.Dachzeichnung.BaseGestellsystem

@@ -7,7 +7,7 @@ Imports Galnelio.Artikel
 Imports WelroNo.Dachzeichnung
 Imports System.Xml
 
-Namespace WelroNo.BaseGestellsystem
+Namespace PVscout.BaseGestellsystem
 ''' <summary>
 ''' Wraps one Triton rack variant held in the base-class field m_IGestellsystem. The variant's type
 ''' decides every orientation, fastening and rail answer given here, so set it with

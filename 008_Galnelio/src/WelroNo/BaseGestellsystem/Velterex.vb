@@ -6,7 +6,7 @@ Imports System.Xml
 Imports Galnelio.Lastberechnung
 Imports Galnelio.Interface.Statik
 
-Namespace WelroNo.BaseGestellsystem
+Namespace PVscout.BaseGestellsystem
 ''' <summary>
 ''' Dachzeichnung.BaseGestellsystem für Gestellsystem Velterex.
 ''' </summary>

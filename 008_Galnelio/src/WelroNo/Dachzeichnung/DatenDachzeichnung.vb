@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Xml
 
-Namespace WelroNo.Dachzeichnung
+Namespace PVscout.Dachzeichnung
     Partial Public Class DatenDachzeichnung
         Inherits Galnelio.Dachzeichnung.Data.Dachzeichnung
 

@@ -3,7 +3,7 @@ Imports Galnelio.Interface.Gestellsystem
 Imports Galnelio.Typ
 Imports Calnovia.Statik.Aufstaenderung
 
-Namespace WelroNo.Gestellsystem
+Namespace PVscout.Gestellsystem
     ''' <summary>
     ''' Definiert den Typ
     ''' </summary>

@@ -11,7 +11,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 Imports WelroNo.Dachzeichnung.Data.Item
 
-Namespace WelroNo.Dachzeichnung.Data
+Namespace PVscout.Dachzeichnung.Data
 Public Class CrossRail
     Inherits Item
 

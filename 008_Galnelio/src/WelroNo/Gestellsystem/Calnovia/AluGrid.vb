@@ -7,7 +7,7 @@ Imports Galnelio.[Interface].Statik
 Imports WelroNo.Dachzeichnung
 Imports Galnelio.[Interface].BillOfMaterials
 
-Namespace WelroNo.Gestellsystem.Calnovia
+Namespace PVscout.Gestellsystem.Calnovia
 Partial Public Class AluGrid
     Inherits BasisGestellsystem
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem

@@ -4,7 +4,7 @@ Imports Galnelio.Dachzeichnung
 Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.Dachzeichnung.XML
 
-Namespace WelroNo.Gestellsystem.Calnovia
+Namespace PVscout.Gestellsystem.Calnovia
   ''' <summary>
   ''' One rail-free rack unit with links to neighbouring units on the left, right, top and bottom.
   ''' The links are stored as IDs in XML and rebuilt as references after loading.

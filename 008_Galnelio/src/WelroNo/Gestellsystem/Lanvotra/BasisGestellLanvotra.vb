@@ -9,7 +9,7 @@ Imports Galnelio.Dachzeichnung.BedarfsListe
 Imports Galnelio.Interface.BillOfMaterials
 Imports Galnelio.Interface.Gestellsystem
 
-Namespace WelroNo.Gestellsystem.Lanvotra
+Namespace PVscout.Gestellsystem.Lanvotra
 
     ''' <summary>
     ''' Abstract base for one rack system. It holds the settings that the parts list and clamp

@@ -1,6 +1,6 @@
 Imports System.Xml
 Imports Galnelio.Interface.Gestellsystem
-Namespace WelroNo.Gestellsystem.MiveTro
+Namespace PVscout.Gestellsystem.MiveTro
 Partial Public Class Aufstaenderung
     Inherits BasisGestellMiveTro
     Implements IEindimensionalesGestellsystem

@@ -7,7 +7,7 @@ Imports Galnelio.Interface.Gestellsystem
 Imports MiveTro.Artikel
 Imports MiveTro.Typ
 
-Namespace WelroNo.Gestellsystem.MiveTro
+Namespace PVscout.Gestellsystem.MiveTro
 	'Basisklasse für alle MiveTro - Gestellkomponenten
 	Public MustInherit Class BasisGestellMiveTro
 		Implements IGestellsystem, IEquatable(Of Object)

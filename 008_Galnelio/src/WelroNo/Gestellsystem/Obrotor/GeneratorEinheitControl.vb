@@ -1,7 +1,7 @@
 Imports Galnelio.Dachzeichnung
 Imports Galnelio.Dachzeichnung.Controls
 
-Namespace WelroNo.Gestellsystem.Obrotor
+Namespace PVscout.Gestellsystem.Obrotor
     ''' <summary>
     ''' Generatoreinheit-Control Obrotor
     ''' </summary>

@@ -3,7 +3,7 @@ Imports Galnelio.Interface
 Imports System.Xml.Serialization
 Imports Microsoft.VisualBasic
 
-Namespace WelroNo.Gestellsystem.Renvotro
+Namespace PVscout.Gestellsystem.Renvotro
     ''' <summary>
     ''' One ballast entry (category, colour, weight, note, spread on four sides), saved to XML
     ''' through IXmlSerializable.

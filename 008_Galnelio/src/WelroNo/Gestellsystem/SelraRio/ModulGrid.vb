@@ -1,4 +1,4 @@
-Namespace WelroNo.Gestellsystem.SelraRio
+Namespace PVscout.Gestellsystem.SelraRio
 
     Public Class GeneratorEinheitReihe
         Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe

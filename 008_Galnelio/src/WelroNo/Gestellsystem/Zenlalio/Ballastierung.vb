@@ -6,7 +6,7 @@ Imports System.Xml.Schema
 Imports System.Xml.Serialization
 
 
-Namespace WelroNo.Gestellsystem.Zenlalio
+Namespace PVscout.Gestellsystem.Zenlalio
 
 ''' <summary>
 ''' Ballastierung: Was und wie viel noch dazugegeben werden soll
