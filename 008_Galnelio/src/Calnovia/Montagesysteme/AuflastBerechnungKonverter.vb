@@ -279,8 +279,8 @@ Namespace Calnovia.Montagesysteme
             With l_Randbereich
                 ' The a2 edge distance is computed from the width and the a1 distance from the
                 ' height; keep this pairing when changing either call.
-                .AbstandObenUnten = CDbl(Galnelio.Statik.ZoneEinteilungFlachdach.get_a2_mm(CDec(p_DachHoehe_mm), p_Dachabmessungen_mm.Width))
-                .AbstandSeitlich = CDbl(Galnelio.Statik.ZoneEinteilungFlachdach.get_a1_mm(CDec(p_DachHoehe_mm), p_Dachabmessungen_mm.Height))
+                .AbstandObenUnten = CDbl(Galnelio.Statik.ZoneEinteilungFlachdach.a2_mm(CDec(p_DachHoehe_mm), p_Dachabmessungen_mm.Width))
+                .AbstandSeitlich = CDbl(Galnelio.Statik.ZoneEinteilungFlachdach.a1_mm(CDec(p_DachHoehe_mm), p_Dachabmessungen_mm.Height))
             End With
 
             Return l_Randbereich

@@ -191,6 +191,11 @@ Namespace Calnovia.Typ
             Me.m_TextKey = String.Empty
             Me.m_Dachform = String.Empty
         End Sub
+        Public Sub New(ByVal p_TextKey As String, ByVal p_Dachform As String)
+            MyBase.New()
+            Me.m_TextKey = p_TextKey
+            Me.m_Dachform = p_Dachform
+        End Sub
         Public Function Copy() As Befestigungsmittel
             Try
                 Dim tmp As New Befestigungsmittel

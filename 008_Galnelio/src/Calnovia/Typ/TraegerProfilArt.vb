@@ -172,6 +172,17 @@ Partial Public Class TraegerProfilArt
         Me.m_ArtikelNummerKunststoffEndkappe = String.Empty
         Me.m_KlickInSchraubKanalVorhanden = False
     End Sub
+    Public Sub New(ByVal p_TextKey As String, ByVal p_NameResourceStreamIcon As String, ByVal p_ArtikelNummerStange4m As String, ByVal p_ArtikelNummerStange6m As String, ByVal p_ArtikelNummerZuschnitt As String, ByVal p_ArtikelNummerVerbinder As String, ByVal p_ArtikelNummerKunststoffEndkappe As String, ByVal p_KlickInSchraubKanalVorhanden As Boolean)
+        MyBase.New()
+        Me.m_TextKey = p_TextKey
+        Me.m_NameResourceStreamIcon = p_NameResourceStreamIcon
+        Me.m_ArtikelNummerStange4m = p_ArtikelNummerStange4m
+        Me.m_ArtikelNummerStange6m = p_ArtikelNummerStange6m
+        Me.m_ArtikelNummerZuschnitt = p_ArtikelNummerZuschnitt
+        Me.m_ArtikelNummerVerbinder = p_ArtikelNummerVerbinder
+        Me.m_ArtikelNummerKunststoffEndkappe = p_ArtikelNummerKunststoffEndkappe
+        Me.m_KlickInSchraubKanalVorhanden = p_KlickInSchraubKanalVorhanden
+    End Sub
     ''' <summary>
     ''' The copy has no link to this instance, so editing it leaves the shared instances such as
     ''' SOLO_05 unchanged. On failure it logs and returns Nothing, so callers must handle a Nothing

@@ -133,7 +133,7 @@ Public NotInheritable Class Berechnungen
     Public Function Gesamthoehe_mm() As Double
         ' Deflector rise minus support height. Example: height 500 at 30° gives 250, and a 50
         ' support leaves 200. With no matching deflector this throws.
-        Return Me.WindsafeBlech.Hoehe * Math.Abs(Math.Sin(Me.WindsafeBlech.Anstellwinkel * Math.PI / 180)) - Me.HoeheModulauflager_mm
+        Return Me.WindsafeBlech.Hoehe * Math.Abs(System.Math.Sin(Me.WindsafeBlech.Anstellwinkel * System.Math.PI / 180)) - Me.HoeheModulauflager_mm
     End Function
 
     Public Function Modulausladung_mm() As Double
@@ -156,13 +156,13 @@ Public NotInheritable Class Berechnungen
 
     Public Function RealerAufstaenderungswinkel_Grad() As Double
         ' Tilt that results from the actual height. Example: 979.8 / 1000 gives about 11.5°.
-        Return Math.Max(0, Math.Acos(Me.Modulausladung_mm / Me.PvModul.Breite_mm) / Math.PI * 180)
+        Return Math.Max(0, System.Math.Acos(Me.Modulausladung_mm / Me.PvModul.Breite_mm) / System.Math.PI * 180)
     End Function
 
     Public Function VerschattungsAbstand_mm() As Double
         ' Shadow length at the given sun elevation. Example: 200 / tan 20° is about 549.5. A sun
         ' angle of 0, the constructor default, gives infinity.
-        Return ((Me.Gesamthoehe_mm / Math.Tan(Me.Sonneneinstrahlwinkel * Math.PI / 180)))
+        Return ((Me.Gesamthoehe_mm / System.Math.Tan(Me.Sonneneinstrahlwinkel * System.Math.PI / 180)))
     End Function
 #End Region
 

@@ -93,7 +93,7 @@ Public Class Endkappe
         ' Numbers are parsed with this fixed culture, not the thread's current one, so the table's
         ' decimal separator is read the same way regardless of the user's regional settings.
         Dim l_CultureInfo_de_DE As New Globalization.CultureInfo(127)
-        Dim l_Daten As New IO.StringReader(My.Resources.AluGrid_Endkappen)
+        Dim l_Daten As New IO.StringReader(Global.My.Resources.AluGrid_Endkappen)
         Dim l_Listeeinlesen As New List(Of Endkappe)
         Dim l_Eintrag As String
         ' The first line is a header and is skipped.
@@ -238,7 +238,7 @@ Public Class Modulauflager
 
     Private Shared Function einlesen() As List(Of Modulauflager)
         Dim l_CultureInfo_de_DE As New Globalization.CultureInfo(127)
-        Dim l_Daten As New IO.StringReader(My.Resources.AluGrid_Modulauflage)
+        Dim l_Daten As New IO.StringReader(Global.My.Resources.AluGrid_Modulauflage)
         Dim l_Listeeinlesen As New List(Of Modulauflager)
         Dim l_Eintrag As String
         l_Eintrag = l_Daten.ReadLine
@@ -377,7 +377,7 @@ Public Class Modultragprofil
 #Region "Methoden"
     Private Shared Function einlesen() As List(Of Modultragprofil)
         Dim l_CultureInfo_de_DE As New Globalization.CultureInfo(127)
-        Dim l_Daten As New IO.StringReader(My.Resources.AluGrid_Modultragprofil)
+        Dim l_Daten As New IO.StringReader(Global.My.Resources.AluGrid_Modultragprofil)
         Dim l_Listeeinlesen As New List(Of Modultragprofil)
         Dim l_Eintrag As String
         l_Eintrag = l_Daten.ReadLine

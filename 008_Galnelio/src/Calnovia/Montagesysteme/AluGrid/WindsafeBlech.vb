@@ -69,7 +69,7 @@ Public Class WindsafeBlech
   Private Shared Function einlesen() As List(Of WindsafeBlech)
     Dim ci As New CultureInfo("de-DE")
 
-    Dim sr As New System.IO.StringReader(My.Resources.Resources.AluGrid_WindsafeBleche)
+    Dim sr As New System.IO.StringReader(Global.My.Resources.Resources.AluGrid_WindsafeBleche)
     Dim Liste As New List(Of WindsafeBlech)
 
     Dim zeile As String
