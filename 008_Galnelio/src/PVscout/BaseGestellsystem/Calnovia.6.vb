@@ -12,7 +12,6 @@ Namespace PVscout.BaseGestellsystem
 Partial Public Class Calnovia
     Inherits PVscout.Dachzeichnung.BaseGestellsystem
 
-    Public Property TraegerProfilArt As Global.Calnovia.Typ.TraegerProfilArt
 
     ''' <summary>
     ''' Erzeugt den Plan Inbusschraube(n) M8 alle Sorten in der dazugehörigen Montageanleitung

@@ -64,6 +64,13 @@ Namespace PVscout.Dachzeichnung
             m_Anstellwinkel_grad = 0
         End Sub
         ''' <summary>
+        ''' Wie New(), dazu der Sprachschlüssel des Herstellers, den GestellsystemHersteller übersetzt.
+        ''' </summary>
+        Public Sub New(ByVal p_GestellsystemHersteller As String)
+            Me.New()
+            Me.m_GestellsystemherstellerKey = p_GestellsystemHersteller
+        End Sub
+        ''' <summary>
         ''' Klont den Basis Gestell Typ.
         ''' </summary>
         ''' <param name="p_obj">das BaseGestell Objekt welches das Klon Ergebnis aufnehmen soll</param>

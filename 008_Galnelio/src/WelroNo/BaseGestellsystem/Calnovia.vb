@@ -17,27 +17,7 @@ Namespace PVscout.BaseGestellsystem
 
 
 #Region "Variablen"
-
-        Private m_Klemmsystem As OL.Klemmsystem
-        Private m_Holzschraube As OA.Schraube
-        Private m_KlickTop As Boolean
-        Private m_Schiene6MeterVerwenden As Boolean
-        Private m_Stuetze As OA.Stuetze
-        Private m_UnterstuetzterModultyp As ModulTyp  'Wird nur bei Auswahl der Moduorientierung benötigt
-
-        Private m_RapidKlemmeVerwenden As Boolean
-        Private m_KralleKlemmeVerwenden As Boolean
-        Private m_EloxierteKlemmenVerwenden As Boolean
-        Private m_UnterlegplatteVerwenden As Boolean
-        Private m_AltenKabelClipVerwenden As Boolean
-        Private m_Erdungsmittelklemme As Boolean
-
-        Private m_GewuenschteStangenLaengeFuerStuecklistenBerechnung_m As Decimal
-        Private m_CalnoviaDacheindeckung As OL.Befestigungsmittel
-        Private m_HakenVariante As OA.Haken.Variante
-
-        'Sparring
-        Private m_gestellBelegung As Global.Galnelio.Typ.GestellBelegung
+        ' Die Felder stehen in PVscout/BaseGestellsystem/Calnovia.vb (Region "Eigenschaften").
 
 #End Region
 

@@ -1,8 +1,8 @@
 Imports Galnelio.Dachzeichnung.Controls
-Namespace PVscout.Controls.Struktur
+Namespace Global
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmStoerobjekt
-    Inherits PVscout.Controls.FrmBase
+    Inherits FrmBase
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     <System.Diagnostics.DebuggerNonUserCode()> _

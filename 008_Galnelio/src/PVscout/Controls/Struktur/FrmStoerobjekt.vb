@@ -1,9 +1,9 @@
 Imports Galnelio.Dachzeichnung.Controls
 Imports Galnelio.Lizenz
-Namespace PVscout.Controls.Struktur
+Namespace Global
 
 Partial Public Class FrmStoerobjekt
-    Inherits PVscout.Controls.FrmBase
+    Inherits FrmBase
 
 #Region "Fields"
 
