@@ -212,7 +212,7 @@ Namespace Galnelio.Controls.Diagramm
                 ' legend at 0,0.
                 rand = 10
 
-                Select Case LegendePosition
+                Select Case LegendeAusrichtung
                     Case enumLegendePosition.untenRechts
                         x_start = New Decimal(DiagrammBreite - sizeLegende.Width - rand)
                         y_start = New Decimal(Me.Height - sizeLegende.Height - rand)

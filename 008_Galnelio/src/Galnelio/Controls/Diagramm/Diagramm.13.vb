@@ -27,7 +27,7 @@ Namespace Galnelio.Controls.Diagramm
         ''' </summary>
         Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As System.EventArgs)
             If TypeOf Me Is Galnelio.Language.IControlMultiLanguage Then
-                Galnelio.Language.UiCtrlSprache.remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
+                Global.PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
             End If
         End Sub
 
