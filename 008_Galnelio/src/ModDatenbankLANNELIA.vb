@@ -610,15 +610,15 @@ Module ModDatenbankLANNELIA
         Dim tmp_SchienenTyp As Typ.Schienentyp
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400341", "400341") 'Basisprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400341", "400341") 'Basisprofil 40
         _return.Add(tmp_SchienenTyp)
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400342", "400342") 'Modulträgerprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400342", "400342") 'Modulträgerprofil 40
         _return.Add(tmp_SchienenTyp)
 
         'Automatisch generierter Typ 1x
-        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)(New Typ.Profilart() {Typ.Profilart.Basisprofil, Typ.Profilart.Basisprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400343", "400343") 'Basisprofil 40
+        tmp_SchienenTyp = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Basisprofil}), New ArtikelText("DCH 40", "", "", "", "", ""), False, "400343", "400343") 'Basisprofil 40
         _return.Add(tmp_SchienenTyp)
 
         Return _return
@@ -1011,7 +1011,7 @@ Module ModDatenbankLANNELIA
     ''' the data file holds the ranges built in erzeugeKlemmen, 34 mm and 35 mm both find end clamp
     ''' 400215 (33 to 35). 32.5 mm lies between 32 and 33 and finds no end clamp.
     ''' </summary>
-    Public Function getDatabaseKlemmeLANNELIA(ByVal p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As Artikel.Klemme
+    Public Function getDatabaseKlemmeLANNELIA(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As Artikel.Klemme
         Dim tmp_Klemmen As New List(Of Artikel.Klemme)
         tmp_Klemmen = getDatabaseKlemmenLANNELIA()
 

@@ -69,9 +69,9 @@ Namespace Galnelio.PVscout
         ''' are.
         ''' </summary>
         Public Sub initFonts()
-            m_fontsKey = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Bold)
-            m_fontsValue = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
-            m_fontsUnit = New Font(PVscout.Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
+            m_fontsKey = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Bold)
+            m_fontsValue = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
+            m_fontsUnit = New Font(Style.Font.Allgemein.getDefaultFontFamily, 10, FontStyle.Regular)
         End Sub
 
         Private Function druckeVerkabelung(ByVal p_printingArea As RectangleF) As Boolean
@@ -96,7 +96,7 @@ Namespace Galnelio.PVscout
             Return p_rect
         End Function
 
-        Private Function drucke_Verkabelung_Information(ByVal p_printingArea As RectangleF, ByVal p_pos As Integer, ByVal p_StreckenNummer As Integer, ByVal p_KabelStrecke As PVscout.Artikel.KabelStrecke) As RectangleF
+        Private Function drucke_Verkabelung_Information(ByVal p_printingArea As RectangleF, ByVal p_pos As Integer, ByVal p_StreckenNummer As Integer, ByVal p_KabelStrecke As Global.PVscout.Artikel.KabelStrecke) As RectangleF
             Dim x As Single
             Dim width As Single
             Dim areaWidth As Single
