@@ -151,6 +151,59 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Maske As Globals.Enums.Maske
+            Get
+                Return Me.ValueMaske
+            End Get
+            Set(ByVal value As Globals.Enums.Maske)
+                Me.ValueMaske = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueWidth As Integer
+            Get
+                Return Me.WidthValue
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthValue = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Der größte erlaubte Wert, wie MaxValue.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Maximum As Decimal
+            Get
+                Return Me.MaxValue
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MaxValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Description As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueForeColor As System.Drawing.Color
+            Get
+                Return Me.ForeColorTxt
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.ForeColorTxt = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

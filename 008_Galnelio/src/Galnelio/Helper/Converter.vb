@@ -157,13 +157,13 @@ Namespace Galnelio.Helper
             Dim numberStyle As NumberStyles
             numberStyle = NumberStyles.AllowCurrencySymbol
 
-            If DirectCast(you, LabelNumLanguage).DecimalSeperatorAllowed Then
+            If DirectCast(you, Controls.LabelNumLanguage).DecimalSeperatorAllowed Then
                 numberStyle = numberStyle Or NumberStyles.AllowDecimalPoint
             End If
-            If DirectCast(you, LabelNumLanguage).PlusMinusAllowed Then
+            If DirectCast(you, Controls.LabelNumLanguage).PlusMinusAllowed Then
                 numberStyle = numberStyle Or NumberStyles.AllowLeadingSign
             End If
-            If DirectCast(you, LabelNumLanguage).PlusMinusAllowed Then
+            If DirectCast(you, Controls.LabelNumLanguage).PlusMinusAllowed Then
                 numberStyle = numberStyle Or NumberStyles.AllowLeadingSign
             End If
             Return parseLabelStringToDecimal(str, you, numberStyle)
@@ -175,32 +175,32 @@ Namespace Galnelio.Helper
             Dim numberStyle As NumberStyles
             numberStyle = NumberStyles.AllowCurrencySymbol
 
-            If DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlOhneNachkommaStellenMitTausendertrennzeichen Then
+            If DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlOhneNachkommaStellenMitTausendertrennzeichen Then
                 ' The thousands masks allow the decimal point as well, including
                 ' ZahlOhneNachkommaStellenMitTausendertrennzeichen.
                 numberStyle = numberStyle Or NumberStyles.AllowThousands Or NumberStyles.AllowDecimalPoint
             End If
             ' you must be both a LabelMaskedLanguage and a LabelNumLanguage for these casts to
             ' succeed.
-            If DirectCast(you, LabelNumLanguage).PlusMinusAllowed Then
+            If DirectCast(you, Controls.LabelNumLanguage).PlusMinusAllowed Then
                 numberStyle = numberStyle Or NumberStyles.AllowLeadingSign
             End If
             ' Any listed mask allows the decimal point even when DecimalSeperatorAllowed is False.
             ' The list includes ZahlOhneNachkommaStellen.
-            If DirectCast(you, LabelNumLanguage).DecimalSeperatorAllowed OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1 OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2 OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen3 OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen4 OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen6 OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen6MitTausendertrennzeichen OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlMitNoetigenAberMaximal8NachStellenGetrimmt OrElse
-                DirectCast(you, LabelMaskedLanguage).Maske = Enums.Maske.ZahlOhneNachkommaStellen Then
+            If DirectCast(you, Controls.LabelNumLanguage).DecimalSeperatorAllowed OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1 OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen1MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2 OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen3 OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen4 OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen6 OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlNachStellen6MitTausendertrennzeichen OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlMitNoetigenAberMaximal8NachStellenGetrimmt OrElse
+                DirectCast(you, Controls.LabelMaskedLanguage).Maske = Enums.Maske.ZahlOhneNachkommaStellen Then
                 numberStyle = numberStyle Or NumberStyles.AllowDecimalPoint
             End If
 
