@@ -16,4 +16,25 @@ Public Class ControlsTest
         Assert.Equal("212006", mitLink.Link)
     End Sub
 
+    <Fact>
+    Public Sub ListenSortierungUeberstehtSpeichernUndSortiertNachIhrerSpalte()
+        Dim sortierung As New ListViewSorting("lvPVModule", 1, False)
+        Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(ListViewSorting))
+        Dim text As New IO.StringWriter()
+        serializer.Serialize(text, sortierung)
+        Dim gelesen As ListViewSorting = CType(serializer.Deserialize(New IO.StringReader(text.ToString())), ListViewSorting)
+        Assert.Equal("lvPVModule", gelesen.NameListView)
+        Assert.Equal(1, gelesen.ColumnIndex)
+        Assert.False(gelesen.Ascending)
+
+        ' Spalte 1 absteigend, Zahlen nach ihrem Wert: 250 vor 95 vor 60 (als Text stünde 95 vorn).
+        Dim zeilen As New List(Of System.Windows.Forms.ListViewItem)
+        For Each leistung As String In {"95", "250", "60"}
+            zeilen.Add(New System.Windows.Forms.ListViewItem(New String() {"Modul " & leistung, leistung}))
+        Next
+        Dim vergleich As IComparer = gelesen.createIComparer()
+        zeilen.Sort(Function(a, b) vergleich.Compare(a, b))
+        Assert.Equal({"250", "95", "60"}, zeilen.Select(Function(z) z.SubItems(1).Text).ToArray())
+    End Sub
+
 End Class
