@@ -24,6 +24,47 @@ Namespace Galnelio.Standort
             Return m_Windlast_Zone
         End Function
 
+        ''' <summary>
+        ''' Die Schlüssel des Standorts unter den Namen, unter denen Projekt, Filter, Druck und
+        ''' Gestellsysteme sie lesen: Land ist IDLand, Region und Bundesland sind IDRegion, Kontinent
+        ''' ist IDKontinent, Hoehe_m und HoeheNN_m sind Hoehe_NN_m.
+        ''' </summary>
+        Public ReadOnly Property Land() As String
+            Get
+                Return IDLand
+            End Get
+        End Property
+
+        Public ReadOnly Property Region() As String
+            Get
+                Return IDRegion
+            End Get
+        End Property
+
+        Public ReadOnly Property Bundesland() As String
+            Get
+                Return IDRegion
+            End Get
+        End Property
+
+        Public ReadOnly Property Kontinent() As String
+            Get
+                Return IDKontinent
+            End Get
+        End Property
+
+        Public ReadOnly Property Hoehe_m() As Integer
+            Get
+                Return Hoehe_NN_m
+            End Get
+        End Property
+
+        Public ReadOnly Property HoeheNN_m() As Integer
+            Get
+                Return Hoehe_NN_m
+            End Get
+        End Property
+
         ''' <summary>Schreibt eine Protokollzeile auf die Konsole.</summary>
         Private Shared Sub Log(ByVal p_Level As Integer, ByVal p_Ort As Object, ByVal p_Code As Object, ByVal p_Meldung As String)
             Console.WriteLine("Standort [" & CStr(p_Level) & "] " & CStr(p_Ort) & " " & CStr(p_Code) & ": " & p_Meldung)
