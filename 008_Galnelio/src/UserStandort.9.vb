@@ -44,7 +44,7 @@ Partial Public Class UserStandort
     ''' handlers, or these handlers will not compile.
     ''' </summary>
     Private Sub pWindlastzonenkarteFR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim f As FrmStandortFR = New FrmStandortFR(Me.ParentForm, Lang("Windlastzonenkarte"), TryCast(sender, Control).Text)
+        Dim f As Galnelio.FrmStandortFR = New Galnelio.FrmStandortFR(Me.ParentForm, Lang("Windlastzonenkarte"), TryCast(sender, Control).Text)
         RemoveHandler f.WindlastzoneChanged, AddressOf FrmWindlastzone_WindlastzoneChanged
         RemoveHandler f.SchneelastzoneChanged, AddressOf FrmSchneelastzone_SchneelastzoneChanged
         AddHandler f.WindlastzoneChanged, AddressOf FrmWindlastzone_WindlastzoneChanged
@@ -155,5 +155,17 @@ Partial Public Class UserStandort
     End Sub
 
 #End Region
+
+    ''' <summary>Der Text zum Textschlüssel in der eingestellten Sprache.</summary>
+    Private Function Lang(ByVal p_TextKey As String) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    ''' <summary>
+    ''' Zeigt die Zonenkarte; ihre Zonen kommen über die vorher angehängten Handler zurück.
+    ''' </summary>
+    Private Sub InitForm(ByVal p_Form As Form)
+        p_Form.ShowDialog()
+    End Sub
 
 End Class
