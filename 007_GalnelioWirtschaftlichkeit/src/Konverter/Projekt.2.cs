@@ -16,5 +16,19 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             this.m_WirtProjektdaten = p_Projekt.m_WirtProjektdaten;
             this.m_WirtEigenstromnutzung = p_Projekt.m_WirtEigenstromnutzung;
         }
+
+        /// <summary>die Finanzierung unter dem Namen, unter dem das Hauptprogramm sie liest (WirtFinanzierung)</summary>
+        public Finanzierung Finanzierung
+        {
+            get { return this.WirtFinanzierung; }
+            set { this.WirtFinanzierung = value; }
+        }
+
+        /// <summary>die Betriebskosten unter dem Namen, unter dem das Hauptprogramm sie liest (WirtBetriebskosten)</summary>
+        public Betriebskosten Betriebskosten
+        {
+            get { return this.WirtBetriebskosten; }
+            set { this.WirtBetriebskosten = value; }
+        }
     }
 }
