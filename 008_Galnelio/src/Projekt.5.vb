@@ -234,6 +234,23 @@ Partial Public Class Projekt
             m_ACAnschlussplan = value
         End Set
     End Property
+    ''' <summary>der AC-Anschlussplan unter den Namen, unter denen Druck und Module ihn lesen</summary>
+    Public Property AnschlussPlan() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            Return m_ACAnschlussplan
+        End Get
+        Set(ByVal value As Galnelio.ACAnschlussPlan.ACAnschlussPlan)
+            m_ACAnschlussplan = value
+        End Set
+    End Property
+    Public ReadOnly Property ACPlan() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            Return m_ACAnschlussplan
+        End Get
+    End Property
+    Public Function getStandort() As Galnelio.Standort.Standort
+        Return m_Standort
+    End Function
     Public Property BenutzeUserHersteller() As Boolean
         Get
             Return m_BenutzeUserHersteller
