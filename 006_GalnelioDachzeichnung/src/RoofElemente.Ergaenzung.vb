@@ -17,7 +17,9 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Zeigt den Stand nach dem Wechsel der Ansicht.</summary>
     Public Sub AktualisiereStatus()
+        parentRoof.UpdateStatus()
     End Sub
 
     Public Property AktuelleModulbezeichnung As Object
@@ -77,8 +79,9 @@ Partial Public Class RoofElemente
 
     Public Property AuswahlRechteck As RectangleF
 
-    Public Function AutoScrollAktiv() As Object
-        Return Nothing
+    ''' <summary>Die Zeichnung rollt in jeder Ansicht mit, wie init_pictureBoxen es einrichtet.</summary>
+    Public Function AutoScrollAktiv() As Boolean
+        Return True
     End Function
 
     Private m_BauelementEbene As Bildebene
@@ -219,7 +222,12 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property DachDaten As Object
+    ''' <summary>Die Daten der Dachzeichnung (DatenZeichnung des Daches).</summary>
+    Public ReadOnly Property DachDaten As Data.Dachzeichnung
+        Get
+            Return parentRoof.DatenZeichnung
+        End Get
+    End Property
 
     Private m_DachEbene As Bildebene
 
@@ -674,7 +682,9 @@ Partial Public Class RoofElemente
         End Get
     End Property
 
+    ''' <summary>Zeichnet die Module an ihrer neuen Lage.</summary>
     Public Sub NachVerschieben()
+        Me.Invalidate()
     End Sub
 
 
@@ -706,7 +716,15 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Die Bildebene des Daches: das Feld pictureBoxRoof, unter dem die Zeichnung sie anspricht.</summary>
     Public Property PictureBoxDach As PictureBox
+        Get
+            Return Me.pictureBoxRoof
+        End Get
+        Set(ByVal value As PictureBox)
+            Me.pictureBoxRoof = value
+        End Set
+    End Property
 
     Public Property PictureBoxHintergrund As PictureBox
 
@@ -932,7 +950,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Sub SetzeKabelmodus(ByVal p1 As Object)
+    ''' <summary>Schaltet das Zeichnen von Kabeln (kabelModus des Daches) ein oder aus.</summary>
+    Public Sub SetzeKabelmodus(ByVal p_An As Boolean)
+        parentRoof.kabelModus = p_An
     End Sub
 
     Public Sub ShowModulFields()
@@ -1008,7 +1028,9 @@ Partial Public Class RoofElemente
     Public Sub ToogleRoofDesing(ByVal p1 As Object)
     End Sub
 
-    Public Sub TurnOnOffAutoScroll(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Schaltet das Mitrollen des Steuerelements ein oder aus.</summary>
+    Public Sub TurnOnOffAutoScroll(ByVal p_Steuerelement As ScrollableControl, ByVal p_An As Boolean)
+        If p_Steuerelement IsNot Nothing Then p_Steuerelement.AutoScroll = p_An
     End Sub
 
 
@@ -1228,7 +1250,9 @@ Partial Public Class RoofElemente
     Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub aktualisiereDachModus(ByVal p1 As Object)
+    ''' <summary>Der Dachmodus wurde gesetzt: die Ansicht folgt ihm.</summary>
+    Public Sub aktualisiereDachModus(ByVal p_Dachmodus As enumDachModus)
+        Me.RoofAnsichtGeandert(p_Dachmodus)
     End Sub
 
 
@@ -1450,25 +1474,48 @@ Partial Public Class RoofElemente
     End Function
 
 
+    ''' <summary>Die Flaeche (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelectedModuleValidRegion() As Region
-        Return Nothing
+        Return New Region(Me.getSelektiertePVModulePfad())
     End Function
 
-
-    Public Function getSelektiertePVModuleGraphicsPath(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Drawing2D.GraphicsPath
-        Return Nothing
+    ''' <summary>
+    ''' Umriss (cm, wie die Dachpunkte) der ausgewaehlten Module, um den Versatz verschoben: ein
+    ''' Modul bei 500 mm, 1000 mm breit, um 100 cm verschoben, reicht von 150 bis 250 cm.
+    ''' </summary>
+    Public Function getSelektiertePVModuleGraphicsPath(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single, ByVal p3 As Object) As Drawing2D.GraphicsPath
+        Dim pfad As New Drawing2D.GraphicsPath(Drawing2D.FillMode.Winding)
+        For Each modul As Controls.PVModul In Me.getSelectedPVModule()
+            pfad.AddRectangle(New RectangleF(modul.PositionInMM.X / 10.0F + p_OffsetX_cm, modul.PositionInMM.Y / 10.0F + p_OffsetY_cm, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+        Next
+        Return pfad
     End Function
 
+    ''' <summary>Umriss (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
-        Return Nothing
+        Return Me.getSelektiertePVModuleGraphicsPath(0, 0, Nothing)
     End Function
 
     Public Function getSelektiertesObjektRect() As RectangleF
         Return Nothing
     End Function
 
-    Public Function getValidRegionOhneSelektierteModule(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>
+    ''' Die Flaeche (cm), in die die ausgewaehlten Module geschoben werden duerfen: die gueltige
+    ''' Dachflaeche (mm, in cm umgerechnet) ohne die Flaechen der nicht ausgewaehlten Module.
+    ''' </summary>
+    Public Function getValidRegionOhneSelektierteModule(ByVal p_RegionValid_mm As Region) As Region
+        Dim frei As New Region(p_RegionValid_mm.GetRegionData())
+        Using umrechnung As New Drawing2D.Matrix()
+            umrechnung.Scale(0.1F, 0.1F)
+            frei.Transform(umrechnung)
+        End Using
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            If Not modul.Selected Then
+                frei.Exclude(New RectangleF(modul.PositionInMM.X / 10.0F, modul.PositionInMM.Y / 10.0F, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+            End If
+        Next
+        Return frei
     End Function
 
     Public Property getXMax As Object
@@ -1480,8 +1527,9 @@ Partial Public Class RoofElemente
     Public Property getYMin As Object
 
 
-    Public Function gibScrollContainer() As Object
-        Return Nothing
+    ''' <summary>Der Rahmen des Daches, in dem die Zeichnung rollt.</summary>
+    Public Function gibScrollContainer() As ScrollableControl
+        Return parentRoof.RoofFrame
     End Function
 
     Public Property hasChanged As Boolean
@@ -1555,8 +1603,9 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Function istModuleAnPosition(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
+    ''' <summary>True, wenn die verschobenen Module nicht ganz in der freien Flaeche liegen (dort liegt schon etwas).</summary>
+    Public Function istModuleAnPosition(ByVal p_RegionVerschoben As Region, ByVal p_RegionFrei As Region) As Boolean
+        Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
     End Function
 
     Public Function istRestloch(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
@@ -1591,7 +1640,9 @@ Partial Public Class RoofElemente
         Return Me.parentRoof.ModusKabelZeichnen = enumModusKabelZeichnen.Wegpunkte
     End Function
 
+    ''' <summary>Passt das Kontextmenue an die neue Ansicht an.</summary>
     Public Sub kontextAnpassen()
+        Me.AnsichtGeandertUndSetztKontextMenue()
     End Sub
 
     Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
@@ -1999,8 +2050,9 @@ Partial Public Class RoofElemente
 
     ''' <summary>
     ''' Liest eine gespeicherte Dachzeichnung ein: zuerst die Dacheckpunkte (gespeichert in mm, Y nach
-    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module, Schienen,
-    ''' Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
+    ''' oben, relativ zum tiefsten Punkt) und den Ursprung links unten, dann Dachkonstruktion, Modulfelder, Module (mit ihren
+    ''' Generatoreinheiten), Schienen,
+    ''' Dachobjekte, Befestigung, Verblechung, Schatten, Anschlussdosen und Kabel in dieser Reihenfolge, so wie
     ''' toDatenDachzeichnung sie schreibt.
     ''' </summary>
     Public Sub RoofEinlesen(ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
@@ -2027,8 +2079,12 @@ Partial Public Class RoofElemente
         Me.LeseQuerlattungEin(p_DatenDachzeichnung)
         Me.LesePVModulFelderEin(p_DatenDachzeichnung)
         Me.LesePVModuleEin(p_DatenDachzeichnung)
+        If p_DatenDachzeichnung.ListePvGeneratorEinheiten IsNot Nothing Then
+            Me.PvGeneratorEinheiten = Me.LesePvGeneratorEinheitenEin(p_DatenDachzeichnung.ListePvGeneratorEinheiten, Me.ListePVModule)
+        End If
         Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
         Me.LeseSchienenEin(p_DatenDachzeichnung)
+        Me.LeseDachobjekteEin(p_DatenDachzeichnung, False, False, False)
         Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
         Me.LeseBuegelEin(p_DatenDachzeichnung)
         Me.LeseVerblechungEin(p_DatenDachzeichnung)
@@ -2801,9 +2857,10 @@ Partial Public Class RoofElemente
         Me.setLanguage()
     End Sub
 
-    ''' <summary>Fuegt die Eintraege fuer Module, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
+    ''' <summary>Fuegt die Eintraege fuer Module, Bearbeiten, Auswahl, Dachkonstruktion, Zoom und Verlauf hinzu und baut das Menue der Strangverschaltung.</summary>
     Public Sub MenueEintraegeHinzufuegen()
         Me.BuildContextMenuModule(m_ContextMenu)
+        Me.BuildContextMenuBearbeiten(m_ContextMenu)
         Me.BuildContextMenuAuswahl(m_ContextMenu)
         Me.BuildContextMenuDachkonstruktion(m_ContextMenu)
         Me.BuildContextMenuZoom(m_ContextMenu)
