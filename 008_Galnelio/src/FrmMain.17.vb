@@ -167,7 +167,7 @@ Partial Public Class FrmMain
         ' The project name is appended only while a project is open and the shown control asks for
         ' it.
         If Not ModPVscout.aktuellesProjekt Is Nothing AndAlso ModPVscout.istProjektGeoeffnet AndAlso ctrl.zeigeProjektNamen Then
-            Me.sINavigationsBereich.Text &= " - " & ModPVscout.aktuellesProjekt.projektName
+            Me.sINavigationsBereich.Text &= " - " & ModPVscout.aktuellesProjekt.Projektdaten.Projektname
         End If
         Me.gotoPage(selectedID)
         ' Double buffering is set again on every tab change, right before the full repaint.

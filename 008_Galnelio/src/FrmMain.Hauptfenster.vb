@@ -19,6 +19,16 @@ Partial Public Class FrmMain
         End Get
     End Property
 
+    ''' <summary>Die Positionseingabe (Dachpunkte, PV-Objekte) im Eigenschaftenbereich.</summary>
+    Public ReadOnly Property Main_Fenster As Galnelio.Controls.PVObjektPosition
+        Get
+            Return Me.toolPvObjekt
+        End Get
+    End Property
+
+    ''' <summary>Das PV-Modul, das die Dachbelegung gerade legt.</summary>
+    Public Property PVModul As Galnelio.Artikel.PVModul
+
     ''' <summary>Alle Bereiche des Fensters (zum Neuladen nach dem Öffnen eines Projekts).</summary>
     Public ReadOnly Property Bereiche As Control.ControlCollection
         Get
@@ -324,7 +334,7 @@ Partial Public Class FrmMain
     ''' <summary>Standort des Projekts und aktiver Navigationsbereich in der Statusleiste.</summary>
     Public Sub aktualisiereStatusleiste()
         If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.Standort IsNot Nothing Then
-            Me.sIStandort.Text = ModPVscout.g_projekt.Standort.Land
+            Me.sIStandort.Text = ModPVscout.g_projekt.Standort.IDLand
         Else
             Me.sIStandort.Text = ""
         End If

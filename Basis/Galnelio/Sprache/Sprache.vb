@@ -13,6 +13,20 @@ Namespace Galnelio.Sprache
         ''' <summary>Die Kultur der eingestellten Sprache; ohne Einstellung die der Oberfläche.</summary>
         Public Shared Property CurrentCultureInfo As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentUICulture
 
+        ''' <summary>Der Name der vor dem letzten Sprachwechsel eingestellten Kultur; Nothing, solange nicht gewechselt wurde.</summary>
+        Public Shared Property LastCultureInfo As String
+
+        Private Shared ReadOnly s_Sprachen As String() = {"de-DE", "en-GB", "es-ES", "fr-FR", "it-IT", "pl-PL"}
+
+        ''' <summary>Die Kulturen der Sprachen, in denen das Programm Texte hat (das Sprachmenü bietet sie an).</summary>
+        Public Shared Function getCultureInfos() As List(Of System.Globalization.CultureInfo)
+            Dim l_Liste As New List(Of System.Globalization.CultureInfo)
+            For Each l_Name As String In s_Sprachen
+                l_Liste.Add(New System.Globalization.CultureInfo(l_Name))
+            Next
+            Return l_Liste
+        End Function
+
         Public Shared Function GetInstance() As Sprache
             If m_Instance Is Nothing Then m_Instance = New Sprache()
             Return m_Instance
