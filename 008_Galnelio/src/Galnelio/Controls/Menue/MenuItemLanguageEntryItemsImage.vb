@@ -60,6 +60,21 @@ Namespace Galnelio.Controls.Menue
             End Set
         End Property
 
+        ''' <summary>
+        ''' Flaggen-Eintrag für p_CultureInfo in der Menüleiste; mit p_Seperator der schmale Trennbalken
+        ''' vor einem Eintrag. Farben aus dem Menüdesign der Firmeneinstellungen.
+        ''' </summary>
+        Public Sub New(ByVal p_CultureInfo As CultureInfo, ByVal p_Seperator As Boolean)
+            m_CultureInfo = p_CultureInfo
+            m_Seperator = p_Seperator
+            m_HintergrundColor = ModPVscout.c_FirmenEinstellungen.MenueDesign.MenuBackColor
+            m_vordergrundColor = ModPVscout.c_FirmenEinstellungen.MenueDesign.MenuForeColor
+            m_HightlightHintergrund2Color = ModPVscout.c_FirmenEinstellungen.MenueDesign.SubMenuBackColor
+            Me.BackColor = m_HintergrundColor
+            Me.ForeColor = m_vordergrundColor
+            If Not m_Seperator Then m_Img = getCurrentCutureImage(False)
+        End Sub
+
         Private Function getCurrentCutureImage(ByVal p_Farbe As Boolean) As Image
             ' True returns the coloured flag; False returns a grey copy.
             Return If(p_Farbe, getCurrentCutureImageRaw(), getSchwarzWeisBild(getCurrentCutureImageRaw))
