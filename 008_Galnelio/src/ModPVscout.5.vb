@@ -447,9 +447,9 @@ Partial Public Module ModPVscout
                     End If
 
                     ' Zellenanzahl aus der Leerlaufspannung abschätzen
-                    pvmodule.Zellen = CInt(Math.Ceiling(CDbl(pvmodule.LeerlaufSpannung) / 0.6))
-                    If Not fehlerhaft AndAlso pvmodule.Zellen Mod 2 > 0 Then
-                        pvmodule.Zellen += 1
+                    pvmodule.ZellenInReihe = CInt(Math.Ceiling(CDbl(pvmodule.LeerlaufSpannung) / 0.6))
+                    If Not fehlerhaft AndAlso pvmodule.ZellenInReihe Mod 2 > 0 Then
+                        pvmodule.ZellenInReihe += 1
                     End If
 
                     ' The marker that lets a row bypass the manufacturer filter also sets it as a

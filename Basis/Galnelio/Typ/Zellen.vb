@@ -11,6 +11,22 @@ Namespace Galnelio.Typ
         DUENNFILM
         TANDEM
         TRIJ
+        CDTE
+        CDTECDS
+        CIGS
+        CIS
+        CSG
+        EFG
+        HIT
+        LGBC
+        MIS
+        MONOPOLY
+        PLUTOMONO
+        PLUTOPOLY
+        RIBBON
+        UMGPOLY
+        ASISINGL
+        BIFACIALMONO
     End Enum
 
 End Namespace

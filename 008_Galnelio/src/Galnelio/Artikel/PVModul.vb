@@ -58,6 +58,7 @@ Namespace Galnelio.Artikel
                 m_Pmpp_PosTol = p_PVModul.m_Pmpp_PosTol
                 m_ZellenInReihe = p_PVModul.m_ZellenInReihe
                 m_ModulRahmen = p_PVModul.m_ModulRahmen
+                kopiereImportwerte(p_PVModul)
             End If
         End Sub
 
@@ -406,6 +407,7 @@ Namespace Galnelio.Artikel
                     m_ModulRahmen = New Galnelio.Typ.PVModulrahmen
                     m_ModulRahmen.ReadXml(p_reader)
                 Case Else
+                    If leseImportwert(p_reader) Then Return True
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
@@ -435,6 +437,7 @@ Namespace Galnelio.Artikel
                 m_ModulRahmen.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             End If
+            schreibeImportwerte(p_writer)
         End Sub
 #End Region
 
