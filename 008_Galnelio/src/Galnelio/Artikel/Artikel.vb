@@ -33,6 +33,16 @@ Namespace Galnelio.Artikel
         ''' <summary>Ob der Artikel in der Datenbank aktiv ist; inaktive Einträge lassen die Suchen in den Datenbanken aus.</summary>
         Public Property Aktiv As Boolean = True
 
+        ''' <summary>Die Bezeichnung in den Sprachen (die erste Beschreibung), wie die Importe sie setzen.</summary>
+        Public Property ArtikelText As Galnelio.Datentypen.ArtikelText
+            Get
+                Return Beschreibung1
+            End Get
+            Set(value As Galnelio.Datentypen.ArtikelText)
+                Beschreibung1 = value
+            End Set
+        End Property
+
         Public Sub New()
             MyBase.New()
         End Sub

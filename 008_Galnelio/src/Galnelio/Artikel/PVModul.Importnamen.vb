@@ -32,16 +32,6 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
-        ''' <summary>Bezeichnung des Moduls in den Sprachen (die erste Beschreibung).</summary>
-        Public Property ArtikelText As Galnelio.Datentypen.ArtikelText
-            Get
-                Return Beschreibung1
-            End Get
-            Set(value As Galnelio.Datentypen.ArtikelText)
-                Beschreibung1 = value
-            End Set
-        End Property
-
         Public Property Bezeichnung As Galnelio.Datentypen.ArtikelText
             Get
                 Return Beschreibung1

@@ -83,6 +83,7 @@ Namespace Galnelio.Artikel
                             End If
                         Next
                     End If
+                    kopiereImportwerte(p_Wechselrichter)
                 End With
             End If
         End Sub
@@ -583,6 +584,7 @@ Namespace Galnelio.Artikel
                 Case "IdcMax_A" : r_tmpIdcMaxGesamtWR_A = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "PdcMax_W" : r_tmpPdcMaxGesamtWR_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case Else
+                    If leseImportwert(p_reader) Then Return True
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
@@ -624,6 +626,7 @@ Namespace Galnelio.Artikel
                 Next
             End If
             p_writer.WriteEndElement()
+            schreibeImportwerte(p_writer)
         End Sub
 #End Region
 
