@@ -67,6 +67,7 @@ Namespace Galnelio.Artikel
                 Erstellungsdatum = p_PvSpeicher.Erstellungsdatum
                 ID = p_PvSpeicher.ID
                 AnzahlBatteriemodule = p_PvSpeicher.AnzahlBatteriemodule
+                kopiereImportwerte(p_PvSpeicher)
             End If
         End Sub
 
@@ -340,6 +341,7 @@ Namespace Galnelio.Artikel
                     m_Laenderfreigabe = New Laenderfreigabe.Laenderfreigabe
                     m_Laenderfreigabe.ReadXml(p_reader)
                 Case Else
+                    If leseImportwert(p_reader) Then Return True
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
@@ -393,6 +395,7 @@ Namespace Galnelio.Artikel
                 m_Laenderfreigabe.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             End If
+            schreibeImportwerte(p_writer)
         End Sub
 
     End Class
