@@ -555,6 +555,12 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
+    Public ReadOnly Property RoofElements As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
     Public ReadOnly Property Zeichnung As RoofElemente
         Get
             Return Me.RoofElemente1

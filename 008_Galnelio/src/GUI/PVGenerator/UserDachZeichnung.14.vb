@@ -23,8 +23,8 @@ Partial Public Class UserDachZeichnung
         ' StatikModulfelder, so the loop further down iterates whatever it already held.
         Me.erstelleStatischeModulfelder()
 
-        CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m = New List(Of PointF)
-        DirectCast(DatenDachzeichnung(RoofComplete), Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen = New List(Of Galnelio.Dachzeichnung.Data.Item)
+        CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m = New List(Of PointF)
+        DirectCast(RoofComplete.Data, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen = New List(Of Galnelio.Dachzeichnung.Data.Item)
 
         'Schienen löschen
         RoofComplete.RoofElements.ListeSchienen.Clear()
@@ -38,18 +38,18 @@ Partial Public Class UserDachZeichnung
         RoofComplete.RoofElements.listeQuerlattung.Clear()
 
         'Aktualisieren in der Auflistung
-        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).PosHorizontalePfeile.UpdateGrid()
-        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).PosVertikalePfeile.UpdateGrid()
-        TryCast(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).ModulfeldInfoAluGrid.AktualisiereGrid()
+        TryCast(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).PosHorizontalePfeile.UpdateGrid()
+        TryCast(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).PosVertikalePfeile.UpdateGrid()
+        TryCast(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).ModulfeldInfoAluGrid.AktualisiereGrid()
 
         ' For Obrotor, both temporary parts lists are reset on the base system and on the frame
         ' system, so the new placement does not add to old counts.
-        If TypeOf DatenDachzeichnung(RoofComplete).Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf RoofComplete.Data.Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
             'Temp Stueckliste loeschen
-            CType(CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStueckliste = New Dictionary(Of String, Double)
-            CType(CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
-            CType(DatenDachzeichnung(RoofComplete).Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStueckliste = New Dictionary(Of String, Double)
-            CType(DatenDachzeichnung(RoofComplete).Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
+            CType(CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStueckliste = New Dictionary(Of String, Double)
+            CType(CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).BasisGestellsystem, PVscout.BaseGestellsystem.Obrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
+            CType(RoofComplete.Data.Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStueckliste = New Dictionary(Of String, Double)
+            CType(RoofComplete.Data.Gestellsystem, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
         End If
 
         ' A fresh list that every field adds its parts to during placement.
@@ -72,7 +72,7 @@ Partial Public Class UserDachZeichnung
     End Sub
 
     Private Sub erstelleStatischeModulfelder()
-        Dim daten = CType(DatenDachzeichnung(RoofComplete), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim daten = CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung)
 
         If Me.RoofComplete.RoofElements.ListePVModule Is Nothing Then Return
         If Me.RoofComplete.RoofElements.ListePVModule.Count = 0 Then Return

@@ -82,11 +82,11 @@ Namespace GUI.PVGenerator
             End If
 
             'Keine Spannweitenpruefung fuer diese Systeme
-            If TypeOf p_re.parentRoof.DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo _
-                OrElse TypeOf p_re.parentRoof.DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo _
-                OrElse TypeOf p_re.parentRoof.DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.MiveTro.EinlagigesKlemmsystem _
-                OrElse TypeOf p_re.parentRoof.DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.MiveTro.ZweilagigesKlemmsystem _
-                OrElse TypeOf p_re.parentRoof.DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
+            If TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo _
+                OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo _
+                OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.MiveTro.EinlagigesKlemmsystem _
+                OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.MiveTro.ZweilagigesKlemmsystem _
+                OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
                 ' These systems return False without pushing anything, so the hook count collected
                 ' above is dropped and no message of this check is shown.
                 Return False
