@@ -457,4 +457,29 @@ Partial Class FrmAuswahlModul
 
     End Sub
 
+    Friend WithEvents Label1 As Galnelio.Controls.Label
+    Friend WithEvents LabelLanguage3 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage16 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage7 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage12 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage13 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage6 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage22 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage1 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage2 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage5 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents ValueString_Modell As Galnelio.Controls.ComboBox
+    Friend WithEvents LabelLanguage2 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents ValueString_Hersteller As Galnelio.Controls.ComboBox
+    Friend WithEvents LabelLanguage1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents UserFilterPVModule1 As GUI.PVGenerator.UserFilterPVModule
+    Friend WithEvents ButtonLanguage1 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents ButtonLanguage2 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents PictureBox1 As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents ButtonLanguage3 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage3 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents Label_LabelDescriptionValueUnitLanguage4 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents ButtonHelp1 As Galnelio.Controls.ButtonHelp
+    Friend WithEvents ButtonHelp2 As Galnelio.Controls.ButtonHelp
+    Friend WithEvents ButtonHelp3 As Galnelio.Controls.ButtonHelp
 End Class

@@ -71,8 +71,8 @@ Public Class UserDachAuswahlelement
         ' 181x150 this asks for 180x149.
         pbRoof.Image = m_roof.getBitmap(pbRoof.Width - 1, pbRoof.Height - 1)
         txtName.Text = m_roof.Name
-        lblNeigungValue.Text = CStr(m_roof.DachNeigung_grad) & getText("")
-        lblAusrichtungValue.Text = CStr(m_roof.Ausrichtung_grad) & getText("")
+        lblNeigungValue.Text = CStr(m_roof.DachNeigung_grad) & Galnelio.Sprache.Sprache.getText("")
+        lblAusrichtungValue.Text = CStr(m_roof.Ausrichtung_grad) & Galnelio.Sprache.Sprache.getText("")
         If m_roof.PVModul Is Nothing Then
             lblModulValue.Text = ""
         ElseIf (m_roof.PVModul.Hersteller & ", " & m_roof.PVModul.Typ).Length <= 45 Then
@@ -102,7 +102,7 @@ Public Class UserDachAuswahlelement
     End Sub
 
     Private Sub btnEdit_Hover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEdit.MouseHover
-        ttEdit.SetToolTip(btnEdit, getText("1303"))
+        ttEdit.SetToolTip(btnEdit, Galnelio.Sprache.Sprache.getText("1303"))
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.Click
@@ -110,7 +110,7 @@ Public Class UserDachAuswahlelement
     End Sub
 
     Private Sub btnDelete_Hover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.MouseHover
-        ttDelete.SetToolTip(btnDelete, getText("713"))
+        ttDelete.SetToolTip(btnDelete, Galnelio.Sprache.Sprache.getText("713"))
     End Sub
 
 
@@ -119,7 +119,7 @@ Public Class UserDachAuswahlelement
     End Sub
 
     Private Sub btnCopy_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.MouseHover
-        ttCopy.SetToolTip(btnCopy, getText("60926"))
+        ttCopy.SetToolTip(btnCopy, Galnelio.Sprache.Sprache.getText("60926"))
     End Sub
     ''' <summary>
     ''' aktualise the name in the gui and the roof object
@@ -147,7 +147,7 @@ Public Class UserDachAuswahlelement
     End Sub
 
     Private Sub pbRoof_Hover(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbRoof.MouseHover
-        ttDach.SetToolTip(pbRoof, getText("713"))
+        ttDach.SetToolTip(pbRoof, Galnelio.Sprache.Sprache.getText("713"))
     End Sub
 
 

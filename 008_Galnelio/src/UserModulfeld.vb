@@ -408,4 +408,26 @@ Partial Public Class UserModulfeld
 
     End Sub
 
+    Friend WithEvents rbAuswahl1 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbAuswahl2 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbAuswahl3 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbAuswahl4 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents pnlAnordnung As Galnelio.Controls.Panel
+    Friend WithEvents rbAnordnung1 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbAnordnung2 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents txtWert1 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents txtWert2 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents txtWert3 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents txtWert4 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents txtAuswahl1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtAuswahl2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtAuswahl3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents pnlOptionen As Galnelio.Controls.Panel
+    Friend WithEvents rbOption1 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbOption2 As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents cboOption As Galnelio.Controls.ComboBox
+    Friend WithEvents txtOption1 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents txtOption2 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents btnNavigation As Galnelio.Controls.ButtonNavLanguage
+    Friend WithEvents txtAuswahl1Zusatz As Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

@@ -581,6 +581,67 @@ Partial Class UserMenuDachzeichnung
 
     End Sub
 
+    Friend WithEvents MenuStripMainCadMenu1 As Galnelio.Controls.MenuStrip
+    Friend WithEvents ToolStripMenuItem1 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem2 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem3 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem4 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem5 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem6 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem7 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem8 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem9 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem10 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem11 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem12 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem13 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem14 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem15 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem16 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem17 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem18 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem19 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem20 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem21 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem22 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem23 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem24 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem25 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem26 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem27 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem28 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem29 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem30 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem31 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem32 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem33 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem34 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem35 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem36 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem37 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem38 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem39 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem40 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem41 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem42 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem43 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem44 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem45 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem46 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem47 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem48 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents ToolStripMenuItem49 As Galnelio.Controls.Menue.ToolStripMenuItemLanguage
 End Class
 
 End Namespace
