@@ -410,6 +410,9 @@ Partial Class PVModul
 
     Public Property Modul As Integer
 
+    ''' <summary>In welche Richtung die Schienen unter dem Modul verlaengert werden koennen (die Pruefung der zweilagigen Klemmsysteme setzt es).</summary>
+    Public Property Verlaengerung As VerlaengerungsMoeglichkeiten = VerlaengerungsMoeglichkeiten.UNBESTIMMT
+
     Public Property Spalte As Integer
 
 

@@ -4,4 +4,7 @@
 Public Enum VerlaengerungsMoeglichkeiten
     KEINE
     Beide
+    UNBESTIMMT
+    VORNE
+    HINTEN
 End Enum

@@ -38,10 +38,10 @@ Partial Public Class UserDachZeichnung
 
         ' Without a DatenDachzeichnung nothing is added or removed, so warnings from the last run
         ' stay as they were.
-        If Me.Dach.Dachzeichnung Is Nothing Then Return
-        If Not TypeOf Me.Dach.Dachzeichnung Is PVscout.Dachzeichnung.DatenDachzeichnung Then Return
+        If Me.Dach.Data Is Nothing Then Return
+        If Not TypeOf Me.Dach.Data Is PVscout.Dachzeichnung.DatenDachzeichnung Then Return
 
-        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(Me.Dach.Dachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(Me.Dach.Data, PVscout.Dachzeichnung.DatenDachzeichnung)
 
         ' This hint is added on every run that gets past the type check and is never removed here.
         Dim hinweisModulbefestigung As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_HINWEIS_MODULBEFESTIGUNG, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
@@ -146,7 +146,7 @@ Partial Public Class UserDachZeichnung
         ' four checks at the end still run for it.
         If daten.Gestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Velterex Then
             'Gestellsystem passt nicht
-            If Me.Dach.Dachzeichnung IsNot Nothing AndAlso Not String.Equals(daten.Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
+            If Me.Dach.Data IsNot Nothing AndAlso Not String.Equals(daten.Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
                 Dim gestellsystemPasstNicht As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_GESTELLSYSTEMPASSENNICHT, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The mismatch warning needs modules but no rails, an unlocked roof, a maker other
                 ' than Welvotia, and the rack check turned on in the settings. If any of these
@@ -169,7 +169,7 @@ Partial Public Class UserDachZeichnung
                daten.Hochsicke Then
                 Dim onefizallHochsicke As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_ONEFIZALL_HOCHSICKE, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The hint stays up while the drawing has no rails and is removed once any exist.
-                If Me.Dach.Dachzeichnung.ListeSchienen Is Nothing OrElse Not Me.Dach.Dachzeichnung.ListeSchienen.Count > 0 Then
+                If Me.Dach.Data.ListeSchienen Is Nothing OrElse Not Me.Dach.Data.ListeSchienen.Count > 0 Then
                     StatusMonitorManager.Instance.Add(onefizallHochsicke)
                 Else
                     StatusMonitorManager.Instance.Remove(onefizallHochsicke)
@@ -182,7 +182,7 @@ Partial Public Class UserDachZeichnung
                 Dim hochsickeBefestigt As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_HOCHSICKE_BFM_DK_BEFESTIGT, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' This check uses the same no-rails test as the hint above, but applies to any
                 ' maker whose rack is not elevated.
-                If Me.Dach.Dachzeichnung.ListeSchienen Is Nothing OrElse Not Me.Dach.Dachzeichnung.ListeSchienen.Count > 0 Then
+                If Me.Dach.Data.ListeSchienen Is Nothing OrElse Not Me.Dach.Data.ListeSchienen.Count > 0 Then
                     StatusMonitorManager.Instance.Add(hochsickeBefestigt)
                 Else
                     StatusMonitorManager.Instance.Remove(hochsickeBefestigt)
@@ -210,7 +210,7 @@ Partial Public Class UserDachZeichnung
 
             Dim moduleNichtVerlaengerbar As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_MODULE_NICHT_VERLAENGERBAR, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' With LanvotraPlan the warning is neither added nor removed.
-            If Not String.Equals(CType(Me.Dach.Dachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN) Then
+            If Not String.Equals(CType(Me.Dach.Data, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN) Then
                 If nichtVerlaengerbar.Count > 0 Then
                     StatusMonitorManager.Instance.Add(moduleNichtVerlaengerbar)
                 Else
@@ -222,8 +222,8 @@ Partial Public Class UserDachZeichnung
             Dim klemmenNichtVorhanden As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.USERDACHZEICHNUNG_WARNUNG_KLEMMEN_NICHT_VORHANDEN, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' Calnovia and RALLATIX racks share one missing-clamps warning. Any other rack type
             ' leaves it in its last state.
-            If TypeOf Me.Dach.Dachzeichnung.Gestell Is PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia Then
-                Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = CType(Me.Dach.Dachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
+            If TypeOf Me.Dach.Data.Gestell Is PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia Then
+                Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = CType(Me.Dach.Data.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
                 If gestellCalnovia.KlemmenVorhanden Then
                     StatusMonitorManager.Instance.Remove(klemmenNichtVorhanden)
                 Else
@@ -231,8 +231,8 @@ Partial Public Class UserDachZeichnung
                 End If
             End If
 
-            If TypeOf Me.Dach.Dachzeichnung.Gestell Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
-                Dim gestellRallaTix As PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix = CType(Me.Dach.Dachzeichnung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
+            If TypeOf Me.Dach.Data.Gestell Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
+                Dim gestellRallaTix As PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix = CType(Me.Dach.Data.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
                 If gestellRallaTix.KlemmenVorhanden Then
                     StatusMonitorManager.Instance.Remove(klemmenNichtVorhanden)
                 Else

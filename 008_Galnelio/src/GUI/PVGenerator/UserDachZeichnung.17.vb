@@ -18,7 +18,7 @@ Partial Public Class UserDachZeichnung
         ' modules offset by any fraction form separate rows.
         Dim reihen = New SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
 
-        For Each pvModul In DirectCast(Dach.Elemente, RoofElemente).ListePVModule
+        For Each pvModul In DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule
             ' Reset first, so the VORNE and KEINE checks below never see a result left from an
             ' earlier run.
             pvModul.Verlaengerung = VerlaengerungsMoeglichkeiten.UNBESTIMMT
@@ -47,7 +47,7 @@ Partial Public Class UserDachZeichnung
                 For Each m1 In values
                     ' Only a module with no neighbour on this side is a row end. The neighbour
                     ' search runs over all modules, not only this row.
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Left_m, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
@@ -86,7 +86,7 @@ Partial Public Class UserDachZeichnung
                 ' Back end pass. A KEINE from the front pass stays, because the first free rail
                 ' here exits the loop instead of overwriting it.
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         ' The lookup position is the right edge moved inwards by the rail width
                         ' times 100, e.g. a width of 0.04 moves it by 4.
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Right_m - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
@@ -119,7 +119,7 @@ Partial Public Class UserDachZeichnung
                 ' Upright modules with horizontal construction: top and bottom ends, tested
                 ' against the upper and lower construction edges on the Grundtraeger.
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Top_m, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
@@ -145,7 +145,7 @@ Partial Public Class UserDachZeichnung
                 Next
 
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         ' Bottom end, looked up from the bottom edge less the rail width times
                         ' 100.
                         Dim dk1 = DirectCast(getDachkonstruktionBeiPosition(m1.Bottom_m - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
@@ -177,7 +177,7 @@ Partial Public Class UserDachZeichnung
                 ' Landscape modules with horizontal construction: top and bottom ends, tested on
                 ' the Modultraeger.
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Top_m, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
@@ -201,7 +201,7 @@ Partial Public Class UserDachZeichnung
                 Next
 
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk1 = DirectCast(getDachkonstruktionBeiPosition(m1.Bottom_m - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk1 IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
@@ -230,7 +230,7 @@ Partial Public Class UserDachZeichnung
                 ' Landscape modules with vertical construction: left and right ends, tested on the
                 ' Grundtraeger.
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Left_m, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
@@ -254,7 +254,7 @@ Partial Public Class UserDachZeichnung
                 Next
 
                 For Each m1 In values
-                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.Elemente, RoofElemente).ListePVModule) Is Nothing Then
+                    If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Right_m - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)

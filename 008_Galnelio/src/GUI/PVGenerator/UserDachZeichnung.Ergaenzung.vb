@@ -10,6 +10,12 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    Public ReadOnly Property Dach As Galnelio.Dachzeichnung.UserRoofComplete
+        Get
+            Return Me.Roof1
+        End Get
+    End Property
+
     Public ReadOnly Property intelliDachEinheit As Galnelio.Dachzeichnung.UserRoofComplete
         Get
             Return Me.Roof1

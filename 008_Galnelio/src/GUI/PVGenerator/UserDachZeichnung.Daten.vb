@@ -1,0 +1,14 @@
+Namespace GUI.PVGenerator
+Partial Class UserDachZeichnung
+
+    ''' <summary>
+    ''' Die Daten der Dachzeichnung dieser Ansicht als Daten des Programms (Nothing, solange das Dach andere hat).
+    ''' </summary>
+    Public ReadOnly Property DatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return TryCast(Me.Roof1.Data, PVscout.Dachzeichnung.DatenDachzeichnung)
+        End Get
+    End Property
+
+End Class
+End Namespace
