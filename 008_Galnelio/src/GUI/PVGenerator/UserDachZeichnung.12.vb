@@ -62,7 +62,7 @@ Partial Public Class UserDachZeichnung
 
         ' This variant only appears when modules are placed. With an empty layout, a mismatch
         ' shows only the roof variant below.
-        If Not TryCast(Me.Zeichnung.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.Zeichnung.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) AndAlso Me.Zeichnung.RoofElemente.ListePVModule.Count > 0 Then
+        If Not TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) AndAlso Me.Zeichnung.RoofElemente.ListePVModule.Count > 0 Then
             ModPVscout.StatusMonitor.Add(MsgWelvotiaParamPasst)
         Else
             ModPVscout.StatusMonitor.Remove(MsgWelvotiaParamPasst)
@@ -70,7 +70,7 @@ Partial Public Class UserDachZeichnung
 
         ' The roof variant does not depend on the module count, so both messages can show at the
         ' same time.
-        If TryCast(Me.Zeichnung.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.Zeichnung.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) Then
+        If TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) Then
             ModPVscout.StatusMonitor.Remove(MsgWelvotiaParamPasstDach)
         Else
             ModPVscout.StatusMonitor.Add(MsgWelvotiaParamPasstDach)
@@ -95,7 +95,7 @@ Partial Public Class UserDachZeichnung
         MsgWelvotiaDachlatte = New SM.Objekt(SM.Message.WELVOTIA_GARLEREN_ZUSAETZLICHE_DACHLATTE, SM.Farbe.OK, SM.Show.NOTALWAYS)
         ' The limit includes its boundary: a spacing of exactly 2.4 already adds the message. It
         ' uses Farbe.OK, unlike the other Garleren warnings.
-        If TryCast(Me.Zeichnung.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).Teleskoprohrabstand >= 2.4 Then
+        If TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).Teleskoprohrabstand >= 2.4 Then
             ModPVscout.StatusMonitor.Add(MsgWelvotiaDachlatte)
         Else
             ModPVscout.StatusMonitor.Remove(MsgWelvotiaDachlatte)
@@ -204,7 +204,7 @@ Partial Public Class UserDachZeichnung
 
             MsgSchnelllast = New SM.Objekt(SM.Message.USERDACHZEICHNUNG_WARNUNG_ALUGRID_SCHNELLAST_ZU_GROSS, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             ' Spans up to and including 2.4 clear the warning. Anything larger adds it.
-            If CType(Me.Zeichnung.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).Spannweite <= 2.4 Then
+            If CType(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).Spannweite <= 2.4 Then
                 ModPVscout.StatusMonitor.Remove(MsgSchnelllast)
             Else
                 ModPVscout.StatusMonitor.Add(MsgSchnelllast)

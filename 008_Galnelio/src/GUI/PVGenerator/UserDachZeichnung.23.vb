@@ -10,7 +10,7 @@ Namespace GUI.PVGenerator
         ''' <summary>
         ''' Checks hooks per square metre for an RALLATIX rack. It only ever sets ret to False, so the
         ''' caller must set it to True first. A passing check leaves ret and meldungen untouched.
-        ''' Zeichnung.Daten.Gestell must be a BasisGestellRallaTix, or the DirectCast throws
+        ''' DatenDachzeichnung.Gestell must be a BasisGestellRallaTix, or the DirectCast throws
         ''' InvalidCastException.
         ''' </summary>
         Private Sub HakenProQmPruefenRALLATIX(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
@@ -29,7 +29,7 @@ Namespace GUI.PVGenerator
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
-            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
                 ' Only rafter points on free roof area count as hooks.
                 If rp.FreeRoofArea Then
                     sHaken += 1
@@ -40,7 +40,7 @@ Namespace GUI.PVGenerator
             ' Qm is a Double quotient: for example, 24 hooks over 12.5 m² gives 1.92. With zero
             ' module area, 0 hooks gives NaN and any other count gives +Infinity. Both make the
             ' comparison below false, so no message is added.
-            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).MaxHakenProQm)
             ' Math.Round(Qm, 2) rounds halves to even. It only shapes the displayed value.
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
@@ -54,7 +54,7 @@ Namespace GUI.PVGenerator
         End Sub
 
         ''' <summary>
-        ''' Same check for a Calnovia rack. Zeichnung.Daten.Gestell must be a
+        ''' Same check for a Calnovia rack. DatenDachzeichnung.Gestell must be a
         ''' BasisGestellCalnovia.
         ''' </summary>
         Private Sub HakenProQmPruefenCalnovia(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
@@ -71,7 +71,7 @@ Namespace GUI.PVGenerator
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
-            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
                 If rp.FreeRoofArea Then
                     sHaken += 1
                 End If
@@ -81,10 +81,10 @@ Namespace GUI.PVGenerator
             ' The rack's Dachneigung is synced to the drawing's pitch before MaxHakenProQm is
             ' read. Reordering these steps would read the limit with the rack's old pitch. It is
             ' written only when the values differ.
-            If DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung <> CDec(Zeichnung.Dachneigung) Then
-                DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung = CDec(Zeichnung.Dachneigung)
+            If DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung <> CDec(Zeichnung.Dachneigung) Then
+                DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung = CDec(Zeichnung.Dachneigung)
             End If
-            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
@@ -96,7 +96,7 @@ Namespace GUI.PVGenerator
         End Sub
 
         ''' <summary>
-        ''' Same check for an LANNELIA rack. Zeichnung.Daten.Gestell must be a BasisGestellLANNELIA.
+        ''' Same check for an LANNELIA rack. DatenDachzeichnung.Gestell must be a BasisGestellLANNELIA.
         ''' </summary>
         Private Sub HakenProQmPruefenLANNELIA(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
             Dim sHaken As Integer
@@ -112,14 +112,14 @@ Namespace GUI.PVGenerator
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
-            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
                 If rp.FreeRoofArea Then
                     sHaken += 1
                 End If
             Next
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
@@ -131,7 +131,7 @@ Namespace GUI.PVGenerator
         End Sub
 
         ''' <summary>
-        ''' Same check for a Lanvotra rack. Zeichnung.Daten.Gestell must be a BasisGestellLanvotra.
+        ''' Same check for a Lanvotra rack. DatenDachzeichnung.Gestell must be a BasisGestellLanvotra.
         ''' </summary>
         Private Sub HakenProQmPruefenLanvotra(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
             Dim sHaken As Integer
@@ -147,14 +147,14 @@ Namespace GUI.PVGenerator
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
-            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
                 If rp.FreeRoofArea Then
                     sHaken += 1
                 End If
             Next
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
@@ -166,7 +166,7 @@ Namespace GUI.PVGenerator
         End Sub
 
         ''' <summary>
-        ''' Same check for a IXRATEC rack. Zeichnung.Daten.Gestell must be a BasisGestellIXRATEC, and
+        ''' Same check for a IXRATEC rack. DatenDachzeichnung.Gestell must be a BasisGestellIXRATEC, and
         ''' Zeichnung.Daten must be a DatenDachzeichnung.
         ''' </summary>
         Private Sub HakenProQmPruefenIxratec(ByRef ret As Boolean, ByRef meldungen As List(Of StatusMonitor.Objekt))
@@ -184,7 +184,7 @@ Namespace GUI.PVGenerator
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
-            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.Elemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
+            For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
                 If rp.FreeRoofArea Then
                     sHaken += 1
                 End If
@@ -194,7 +194,7 @@ Namespace GUI.PVGenerator
             Qm = sHaken / sFlaeche
             ' The IXRATEC limit is looked up per roof form, so it is taken from the drawing's
             ' Dachform.
-            QmMessung = CDbl(DirectCast(Zeichnung.Daten.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).MaxHakenProQm(dach.Dachform))
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).MaxHakenProQm(dach.Dachform))
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
