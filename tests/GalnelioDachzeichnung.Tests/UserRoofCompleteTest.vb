@@ -100,6 +100,92 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' The drawing switches its views: module view, string wiring and the cabling layer. The
+    ' cabling layer of a roof without cables starts in cable drawing mode.
+    <Fact>
+    Public Sub Ansichten_Wechseln()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            For Each modus As enumDachModus In New enumDachModus() {enumDachModus.ModulEbene, enumDachModus.Strangverschaltung, enumDachModus.StrangverschaltungVekabelungsEbene}
+                dach.RoofElemente1.DachModus = modus
+                Assert.Equal(modus, dach.RoofElemente1.DachModus)
+            Next
+            Assert.True(dach.kabelModus)
+        End Using
+    End Sub
+
+    ' A module field of 2 x 3 modules 1000 x 1700 mm at 500 mm from the left edge is moved as a
+    ' whole: 100 cm to the right puts the first module at 500 + 1000 = 1500 mm; another 800 cm
+    ' would take the field (3 x 1000 + 2 x 20 = 3040 mm wide, from 1500 mm) past the 10 m eaves,
+    ' so that move is refused and the field stays.
+    <Fact>
+    Public Sub Module_Verschieben()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim feld As New Controls.ModulField()
+            feld.Left_mm = 500
+            feld.Top_mm = 500
+            feld.ModulAbmessungen_mm = New Size(1000, 1700)
+            feld.ModulGroesse = New Size(20, 20)
+            feld.IstModulFeld = True
+            feld.Zeilenanzahl = 2
+            feld.Spaltenanzahl = 3
+            dach.RoofElemente1.AddModulFeld(feld)
+            Dim erstes As Controls.PVModul = dach.RoofElemente1.ListePVModule(0)
+            Dim x_mm As Integer = erstes.PositionInMM.X
+            For Each modul As Controls.PVModul In dach.RoofElemente1.ListePVModule
+                modul.Selected = True
+            Next
+
+            Assert.True(dach.RoofElemente1.SelectedModulShiftStart(100, 0))
+            Assert.Equal(x_mm + 1000, erstes.PositionInMM.X)
+            Assert.False(dach.RoofElemente1.SelectedModulShiftStart(800, 0))
+            Assert.Equal(x_mm + 1000, erstes.PositionInMM.X)
+        End Using
+    End Sub
+
+    ' A chimney 1 m x 1 m at x 4 m, y 1 m of the drawing's data is read into the control and
+    ' saved back with the same corners (4, 1), (4, 2), (5, 2), (5, 1) m.
+    <Fact>
+    Public Sub Kamin_LesenUndSpeichern()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            daten.ListeDachobjekte.Add(CType(daten.createDachobjekt(1, enumDisturbObjektType.KaminEckig, "Kamin", 400, 100, 1, 1, 0, 1.5D, 0), Data.Dachobjekt))
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Assert.Equal(1, dach.RoofElemente1.ListeStoerObjekte.Count)
+
+            Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            Assert.Equal(1, gespeichert.ListeDachobjekte.Count)
+            Assert.Equal(daten.ListeDachobjekte(0).ListeEckpunkteVonLinksUnten_m, gespeichert.ListeDachobjekte(0).ListeEckpunkteVonLinksUnten_m)
+        End Using
+    End Sub
+
+    ' The program redraws the roof's background (after showing shadows) with UpdateBackground:
+    ' the picture lands on the background layer.
+    <Fact>
+    Public Sub Hintergrund_Zeichnen()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.UpdateBackground()
+            Assert.NotNull(dach.RoofElemente1.BackgroundPicture.Image)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
