@@ -200,4 +200,23 @@ Partial Class FrmKreditkonditionen
         m_AnzahlVariante = m_listeKonditionen(m_SelectedConditionIndex).VariantenListe.Count
     End Sub
 
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBox
+    Friend WithEvents LabelLanguage1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
+    Friend WithEvents LabelLanguage5 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents NumericUpDown1 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents LabelLanguage7 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage10 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage11 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage12 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage13 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage14 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents NumericUpDown2 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents ButtonLanguage1 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents ButtonLanguage2 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents ButtonLanguage3 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
+    Friend WithEvents ButtonLanguage4 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents TextBoxMaskedLanguage1 As Galnelio.Controls.TextBoxMaskedLanguage
 End Class

@@ -433,5 +433,12 @@ Partial Class UserPVSpeicherPraesentation
     End Sub
 
 
+    Friend WithEvents UltraChartSpeicher As Infragistics.Win.UltraWinChart.UltraChart
+    Friend WithEvents pnlChart As Galnelio.Controls.Panel
+    Friend WithEvents pnlNavigation As Galnelio.Controls.Panel
+    Friend WithEvents dtpDatum As System.Windows.Forms.DateTimePicker
+    Friend WithEvents btnVor As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btnAktualisieren As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents tlpKennzahlen As System.Windows.Forms.TableLayoutPanel
 End Class
 End Namespace

@@ -424,5 +424,30 @@ Partial Class UserWirtschaftlichkeitEigenverbrauch
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents LabelLanguage5 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage16 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage9 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage17 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage4 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage8 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents txtMaximalerStromverbrauch As Galnelio.Controls.TextBoxMaskedLanguage
+    Friend WithEvents txtWartung_Wachstum As Galnelio.Controls.TextBoxMaskedLanguage
+    Friend WithEvents txtEnergiekosten_Wachstum As Galnelio.Controls.NumericUpDown
+    Friend WithEvents txtEnergiekosten As Galnelio.Controls.NumericUpDown
+    Friend WithEvents txtWartung As Galnelio.Controls.TextBoxMaskedLanguage
+    Friend WithEvents LabelLanguage14 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage10 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage3 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage11 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage18 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents cbo_NV_Foerderung As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents chkWirtschaftlichkeit As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents ButtonLanguage1 As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents LabelLanguage2 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents txtStromabschlaege As Galnelio.Controls.TextBoxMaskedLanguage
+    Friend WithEvents LabelLanguage6 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelLanguage7 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents cbo_NV_Direktvermarktung_Strombezug As Galnelio.Controls.ComboBoxLanguage
 End Class
 End Namespace
