@@ -17,7 +17,7 @@ Public Class UserWirtschaftlichkeitAusgabe
     ''' <summary>
     ''' This panel never offers the multiple-roofs menu item.
     ''' </summary>
-    Public Function showMenuItemMehrereDaecher() As Boolean
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
         Return False
     End Function
 

@@ -95,7 +95,7 @@ Partial Public Class UserPVSpeicherAlternativen
     ''' Ob das Menüitem Mehrere Dächer zur Verfügung stehen soll. Bei Listen wird der Editor aufgerufen. Das Eintragen soll 
     ''' hier verhindert werden.
     ''' </summary>
-    Public Function showMenuItemMehrereDaecher() As Boolean
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
         ' Always False, so the menu item is never offered in this view.
         Return False
     End Function

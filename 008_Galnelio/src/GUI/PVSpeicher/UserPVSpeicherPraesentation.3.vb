@@ -33,16 +33,16 @@ Partial Public Class UserPVSpeicherPraesentation
 
     Private Sub SavePicture(sender As System.Object, e As System.EventArgs)
         Try
-            Dim orig As Size = Me.tlp_Praesentation.Size
+            Dim orig As Size = Me.pnlChart.Size
 
             Try
-                Dim mySavedSize As Size = Me.tlp_Praesentation.Size
+                Dim mySavedSize As Size = Me.pnlChart.Size
 
                 ' Narrower captures are enlarged to 1000 x 600 so the picture has a usable minimum
                 ' size.
                 If Not (mySavedSize.Width >= 1000) Then
                     ' Grösse auf den Standardwert setzen: 
-                    Me.tlp_Praesentation.Size = New Drawing.Size(1000, 600)
+                    Me.pnlChart.Size = New Drawing.Size(1000, 600)
                 End If
 
                 Dim parent As FrmMain = Program.Fenster
@@ -51,21 +51,21 @@ Partial Public Class UserPVSpeicherPraesentation
                 parent.Width = parent.Width + 1
 
                 ' Legende ausblenden: 
-                Dim legende As CompositeLegend = CType(Me.chrtCharts.CompositeChart.Legends(0), CompositeLegend)
+                Dim legende As CompositeLegend = CType(Me.UltraChartSpeicher.CompositeChart.Legends(0), CompositeLegend)
                 ' The legend object is kept so it can be added back after the capture; the picture
                 ' is taken without it.
                 legende.Border.Thickness = 0
-                Me.chrtCharts.CompositeChart.Legends.Clear()
+                Me.UltraChartSpeicher.CompositeChart.Legends.Clear()
 
-                Dim pic As Bitmap = New Drawing.Bitmap(CType(Me.chrtCharts.Image, Image), New Drawing.Size(Me.chrtCharts.Width, Me.chrtCharts.Height))
+                Dim pic As Bitmap = New Drawing.Bitmap(CType(Me.UltraChartSpeicher.Image, Image), New Drawing.Size(Me.UltraChartSpeicher.Width, Me.UltraChartSpeicher.Height))
 
-                If Me.tlp_Praesentation.Size.Width < 1000 Then
+                If Me.pnlChart.Size.Width < 1000 Then
                     ' originale Grösse wieder herstellen: 
-                    Me.tlp_Praesentation.Size = orig
+                    Me.pnlChart.Size = orig
                 End If
 
                 ' Legende wieder einblenden: 
-                Me.chrtCharts.CompositeChart.Legends.Add(legende)
+                Me.UltraChartSpeicher.CompositeChart.Legends.Add(legende)
 
                 parent = Program.Fenster
                 parent.Width = parent.Width - 2
@@ -77,7 +77,7 @@ Partial Public Class UserPVSpeicherPraesentation
             End Try
 
             ' The original size is restored even when the capture failed.
-            Me.tlp_Praesentation.Size = orig
+            Me.pnlChart.Size = orig
         Catch ex As Exception
         End Try
     End Sub
@@ -91,12 +91,12 @@ Partial Public Class UserPVSpeicherPraesentation
         ' Layout stays suspended while series and legend are rebuilt, and is resumed at the end.
         Program.Fenster.SuspendLayout()
 
-        chrtCharts.BorderStyle = BorderStyle.None
-        chrtCharts.Border.Thickness = 0
-        chrtCharts.BackColor = Me.BackColor
+        UltraChartSpeicher.BorderStyle = BorderStyle.None
+        UltraChartSpeicher.Border.Thickness = 0
+        UltraChartSpeicher.BackColor = Me.BackColor
 
-        columnLayer = CType(chrtCharts.CompositeChart.ChartLayers.FromKey(""), ChartLayerAppearance)
-        lineLayer = CType(chrtCharts.CompositeChart.ChartLayers.FromKey(""), ChartLayerAppearance)
+        columnLayer = CType(UltraChartSpeicher.CompositeChart.ChartLayers.FromKey(""), ChartLayerAppearance)
+        lineLayer = CType(UltraChartSpeicher.CompositeChart.ChartLayers.FromKey(""), ChartLayerAppearance)
 
         columnLayer.Series.Clear()
         lineLayer.Series.Clear()
@@ -110,20 +110,20 @@ Partial Public Class UserPVSpeicherPraesentation
         lineLayer.Series.Add(getErzeugungSeries(myIntervall))
 
         legende = New CompositeLegend()
-        chrtCharts.CompositeChart.Legends.Clear()
+        UltraChartSpeicher.CompositeChart.Legends.Clear()
         legende.ChartLayers.Clear()
 
-        chrtCharts.Dock = DockStyle.Fill
-        chrtCharts.CompositeChart.ChartAreas(0).BoundsMeasureType = MeasureType.Percentage
-        chrtCharts.CompositeChart.ChartAreas(0).Bounds = New Rectangle(0, 0, tlp_Praesentation.Width - 20, tlp_Praesentation.Height - 35)
+        UltraChartSpeicher.Dock = DockStyle.Fill
+        UltraChartSpeicher.CompositeChart.ChartAreas(0).BoundsMeasureType = MeasureType.Percentage
+        UltraChartSpeicher.CompositeChart.ChartAreas(0).Bounds = New Rectangle(0, 0, pnlChart.Width - 20, pnlChart.Height - 35)
 
         legende.ChartLayers.Add(lineLayer)
         legende.ChartLayers.Add(columnLayer)
         legende.Border.Thickness = 0
         ' This is a 30 px strip at the bottom, inset 20 px on each side; a 1000 x 600 chart gives
         ' Rectangle(20, 570, 960, 30).
-        legende.Bounds = New Rectangle(20, chrtCharts.Height - 30, chrtCharts.Width - 40, 30)
-        chrtCharts.CompositeChart.Legends.Add(legende)
+        legende.Bounds = New Rectangle(20, UltraChartSpeicher.Height - 30, UltraChartSpeicher.Width - 40, 30)
+        UltraChartSpeicher.CompositeChart.Legends.Add(legende)
 
         Program.Fenster.ResumeLayout()
     End Sub

@@ -55,10 +55,10 @@ Partial Class UserPVSpeicherPraesentation
         Me.pnlChart = New Galnelio.Controls.Panel()
         Me.pnlNavigation = New Galnelio.Controls.Panel()
         Me.btnZurueck = New Galnelio.Controls.ButtonLanguage()
-        Me.dtpDatum = New System.Windows.Forms.DateTimePicker()
-        Me.btnVor = New Galnelio.Controls.ButtonLanguage()
-        Me.btnAktualisieren = New Galnelio.Controls.ButtonLanguage()
-        Me.tlpKennzahlen = New System.Windows.Forms.TableLayoutPanel()
+        Me.dtpLastgangTag = New System.Windows.Forms.DateTimePicker()
+        Me.btnVorwaerts = New Galnelio.Controls.ButtonLanguage()
+        Me.btnJahresuebersicht = New Galnelio.Controls.ButtonLanguage()
+        Me.tlpPictureSave = New System.Windows.Forms.TableLayoutPanel()
         CType(Me.UltraChartSpeicher, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlChart.SuspendLayout()
         Me.pnlNavigation.SuspendLayout()
@@ -332,10 +332,10 @@ Partial Class UserPVSpeicherPraesentation
         Me.pnlNavigation.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.pnlNavigation.BackgroundColor = System.Drawing.Color.Transparent
         Me.pnlNavigation.BackgroundColor = System.Drawing.Color.Transparent
-        Me.pnlNavigation.Controls.Add(Me.btnAktualisieren)
-        Me.pnlNavigation.Controls.Add(Me.dtpDatum)
+        Me.pnlNavigation.Controls.Add(Me.btnJahresuebersicht)
+        Me.pnlNavigation.Controls.Add(Me.dtpLastgangTag)
         Me.pnlNavigation.Controls.Add(Me.btnZurueck)
-        Me.pnlNavigation.Controls.Add(Me.btnVor)
+        Me.pnlNavigation.Controls.Add(Me.btnVorwaerts)
         Me.pnlNavigation.Location = New System.Drawing.Point(6, 276)
         Me.pnlNavigation.Name = "pnlNavigation"
         Me.pnlNavigation.Size = New System.Drawing.Size(282, 56)
@@ -343,27 +343,27 @@ Partial Class UserPVSpeicherPraesentation
         '
         'btnAktualisieren
         '
-        Me.btnAktualisieren.Bevel = True
-        Me.btnAktualisieren.BorderColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
-        Me.btnAktualisieren.Image = CType(resources.GetObject("btnAktualisieren.Image"), System.Drawing.Image)
-        Me.btnAktualisieren.ImageBackColor = System.Drawing.SystemColors.Control
-        Me.btnAktualisieren.IsToggle = False
-        Me.btnAktualisieren.LineColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.btnAktualisieren.Location = New System.Drawing.Point(3, 31)
-        Me.btnAktualisieren.Name = "btnAktualisieren"
-        Me.btnAktualisieren.OriginalImage = Nothing
-        Me.btnAktualisieren.PressedImage = Nothing
-        Me.btnAktualisieren.RolloverImage = Nothing
-        Me.btnAktualisieren.Size = New System.Drawing.Size(276, 23)
-        Me.btnAktualisieren.TabIndex = 6
-        Me.btnAktualisieren.Text = ""
+        Me.btnJahresuebersicht.Bevel = True
+        Me.btnJahresuebersicht.BorderColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
+        Me.btnJahresuebersicht.Image = CType(resources.GetObject("btnAktualisieren.Image"), System.Drawing.Image)
+        Me.btnJahresuebersicht.ImageBackColor = System.Drawing.SystemColors.Control
+        Me.btnJahresuebersicht.IsToggle = False
+        Me.btnJahresuebersicht.LineColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.btnJahresuebersicht.Location = New System.Drawing.Point(3, 31)
+        Me.btnJahresuebersicht.Name = "btnAktualisieren"
+        Me.btnJahresuebersicht.OriginalImage = Nothing
+        Me.btnJahresuebersicht.PressedImage = Nothing
+        Me.btnJahresuebersicht.RolloverImage = Nothing
+        Me.btnJahresuebersicht.Size = New System.Drawing.Size(276, 23)
+        Me.btnJahresuebersicht.TabIndex = 6
+        Me.btnJahresuebersicht.Text = ""
         '
         'dtpDatum
         '
-        Me.dtpDatum.Location = New System.Drawing.Point(41, 5)
-        Me.dtpDatum.Name = "dtpDatum"
-        Me.dtpDatum.Size = New System.Drawing.Size(200, 20)
-        Me.dtpDatum.TabIndex = 3
+        Me.dtpLastgangTag.Location = New System.Drawing.Point(41, 5)
+        Me.dtpLastgangTag.Name = "dtpDatum"
+        Me.dtpLastgangTag.Size = New System.Drawing.Size(200, 20)
+        Me.dtpLastgangTag.TabIndex = 3
         '
         'btnZurueck
         '
@@ -384,42 +384,42 @@ Partial Class UserPVSpeicherPraesentation
         '
         'btnVor
         '
-        Me.btnVor.Bevel = True
-        Me.btnVor.BorderColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
-        Me.btnVor.Image = CType(resources.GetObject("btnVor.Image"), System.Drawing.Image)
-        Me.btnVor.ImageBackColor = System.Drawing.SystemColors.Control
-        Me.btnVor.IsToggle = False
-        Me.btnVor.LineColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.btnVor.Location = New System.Drawing.Point(247, 2)
-        Me.btnVor.Name = "btnVor"
-        Me.btnVor.OriginalImage = Nothing
-        Me.btnVor.PressedImage = Nothing
-        Me.btnVor.RolloverImage = Nothing
-        Me.btnVor.Size = New System.Drawing.Size(32, 23)
-        Me.btnVor.TabIndex = 4
-        Me.btnVor.Text = ""
+        Me.btnVorwaerts.Bevel = True
+        Me.btnVorwaerts.BorderColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
+        Me.btnVorwaerts.Image = CType(resources.GetObject("btnVor.Image"), System.Drawing.Image)
+        Me.btnVorwaerts.ImageBackColor = System.Drawing.SystemColors.Control
+        Me.btnVorwaerts.IsToggle = False
+        Me.btnVorwaerts.LineColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.btnVorwaerts.Location = New System.Drawing.Point(247, 2)
+        Me.btnVorwaerts.Name = "btnVor"
+        Me.btnVorwaerts.OriginalImage = Nothing
+        Me.btnVorwaerts.PressedImage = Nothing
+        Me.btnVorwaerts.RolloverImage = Nothing
+        Me.btnVorwaerts.Size = New System.Drawing.Size(32, 23)
+        Me.btnVorwaerts.TabIndex = 4
+        Me.btnVorwaerts.Text = ""
         '
         'tlpKennzahlen
         '
-        Me.tlpKennzahlen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.tlpKennzahlen.ColumnCount = 5
-        Me.tlpKennzahlen.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
-        Me.tlpKennzahlen.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
-        Me.tlpKennzahlen.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
-        Me.tlpKennzahlen.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
-        Me.tlpKennzahlen.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
-        Me.tlpKennzahlen.Location = New System.Drawing.Point(294, 175)
-        Me.tlpKennzahlen.Name = "tlpKennzahlen"
-        Me.tlpKennzahlen.RowCount = 2
-        Me.tlpKennzahlen.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.tlpKennzahlen.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.tlpKennzahlen.Size = New System.Drawing.Size(430, 215)
-        Me.tlpKennzahlen.TabIndex = 24
+        Me.tlpPictureSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.tlpPictureSave.ColumnCount = 5
+        Me.tlpPictureSave.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
+        Me.tlpPictureSave.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
+        Me.tlpPictureSave.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
+        Me.tlpPictureSave.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
+        Me.tlpPictureSave.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20.0!))
+        Me.tlpPictureSave.Location = New System.Drawing.Point(294, 175)
+        Me.tlpPictureSave.Name = "tlpKennzahlen"
+        Me.tlpPictureSave.RowCount = 2
+        Me.tlpPictureSave.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpPictureSave.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpPictureSave.Size = New System.Drawing.Size(430, 215)
+        Me.tlpPictureSave.TabIndex = 24
         '
         'UserPVSpeicherPraesentation
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.Controls.Add(Me.tlpKennzahlen)
+        Me.Controls.Add(Me.tlpPictureSave)
         Me.Controls.Add(Me.pnlNavigation)
         Me.Controls.Add(Me.pnlChart)
         Me.Name = "UserPVSpeicherPraesentation"
@@ -436,9 +436,5 @@ Partial Class UserPVSpeicherPraesentation
     Friend WithEvents UltraChartSpeicher As Infragistics.Win.UltraWinChart.UltraChart
     Friend WithEvents pnlChart As Galnelio.Controls.Panel
     Friend WithEvents pnlNavigation As Galnelio.Controls.Panel
-    Friend WithEvents dtpDatum As System.Windows.Forms.DateTimePicker
-    Friend WithEvents btnVor As Galnelio.Controls.ButtonLanguage
-    Friend WithEvents btnAktualisieren As Galnelio.Controls.ButtonLanguage
-    Friend WithEvents tlpKennzahlen As System.Windows.Forms.TableLayoutPanel
 End Class
 End Namespace

@@ -32,8 +32,9 @@ Partial Public Class UserWirtschaftlichkeitEigenverbrauch
 #Region "Sprache"
 #Region "Interface"
     Public Sub setLanguage() Implements Galnelio.Sprache.IControlMultiLanguage.setLanguage
-        Galnelio.Translator.Translator.SetLanguage(Me.Controls)
+        Galnelio.Sprache.Sprache.setLanguage(Me.Controls)
     End Sub
+    Public Property TextKey() As String Implements Galnelio.Sprache.IControlMultiLanguage.TextKey
 #End Region
 #End Region
 

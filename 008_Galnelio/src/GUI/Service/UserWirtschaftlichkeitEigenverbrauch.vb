@@ -1,4 +1,4 @@
-Imports Galnelio.Sprache.IControlMultiLanguage
+Imports Galnelio.Sprache
 
 Imports Galnelio.Typ.Wirtschaftlichkeit
 Imports Galnelio.Typ.Wirtschaftlichkeit.Eigenstromnutzung

@@ -50,7 +50,7 @@ Public Class UserWirtschaftlichkeitsAnalyse
     ''' <history>
     ''' [20.02.2009] erstellt
     ''' </history>
-    Public Function showMenuItemMehrereDaecher() As Boolean
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
         ' Nothing converted to Boolean is False, so this always returns False.
         Return Nothing
     End Function
