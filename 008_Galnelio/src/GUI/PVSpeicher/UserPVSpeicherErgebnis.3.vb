@@ -108,7 +108,7 @@ Namespace GUI.PVSpeicher
 
             ' The image is sized from pbDiagramm before the dialog is shown. Each click builds a
             ' new modal form; none is kept.
-            frmDiagramm.pbDiagramm.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagramm.Width, frmDiagramm.pbDiagramm.Height)("")
+            frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)("")
             frmDiagramm.ShowDialog()
 
         End Sub
@@ -125,10 +125,10 @@ Namespace GUI.PVSpeicher
                 ' pbDiagramm's size.
                 lx.Width = 400
                 lx.Height = 600
-                lx.pbDiagramm.BackgroundImageLayout = ImageLayout.Center
+                lx.pbDiagram.BackgroundImageLayout = ImageLayout.Center
                 ' The chart is 20 pixels narrower than the picture box (for example 360 gives 340)
                 ' and is centred in it.
-                lx.pbDiagramm.BackgroundImage = ModPVscout.GetDiagrammEigenverbrauch(lx.pbDiagramm.Width - 20, lx.pbDiagramm.Height, m_KombinationMitAkkuList.getItem(m_index), False)
+                lx.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammEigenverbrauch(lx.pbDiagram.Width - 20, lx.pbDiagram.Height, m_KombinationMitAkkuList.getItem(m_index), False)
                 lx.Show()
             Else
                 lx.BringToFront()
