@@ -73,10 +73,10 @@ Partial Class UserWirtschaftlichkeitsFinanzierung
     Friend WithEvents labJahr4 As Galnelio.Controls.LabelLanguage
     Friend WithEvents labJahr5 As Galnelio.Controls.LabelLanguage
     Friend WithEvents NumericUpDownJahr1 As Galnelio.Controls.NumericUpDown
-    Friend WithEvents NumericUpDownJahr2 As Galnelio.Controls.NumericUpDown
-    Friend WithEvents NumericUpDownJahr3 As Galnelio.Controls.NumericUpDown
-    Friend WithEvents NumericUpDownJahr4 As Galnelio.Controls.NumericUpDown
-    Friend WithEvents NumericUpDownJahr5 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents TxtJahr5 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents Txtjahr6 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents TxtJahr7 As Galnelio.Controls.NumericUpDown
+    Friend WithEvents TxtJahr8 As Galnelio.Controls.NumericUpDown
     Friend WithEvents comboEinkommenKoerperschaftssteuer As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents labEinkommenKoerperschaftssteuer As Galnelio.Controls.LabelLanguage
     Friend WithEvents labHebesatz As Galnelio.Controls.LabelLanguage
