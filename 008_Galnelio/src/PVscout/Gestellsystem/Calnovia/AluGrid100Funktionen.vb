@@ -9,55 +9,55 @@ Public Class AluGrid100Funktionen
     ''' These numbers are looked up once, when the class is first used, and are shared by all
     ''' callers. The selection, height and length functions all compare against these same values.
     ''' </summary>
-    Public Shared c_Ballastschacht_L1300 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396378)
-    Public Shared c_Ballastschacht_L1381_1439 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396402)
-    Public Shared c_Ballastschacht_L1440_1500 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396426)
-    Public Shared c_Ballastschacht_L1501_1559 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396450)
-    Public Shared c_Ballastschacht_L1560_1620 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396474)
-    Public Shared c_Ballastschacht_L1621_1680 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396498)
-    Public Shared c_Ballastschacht_L1681_1740 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396522)
-    Public Shared c_Ballastschacht_L1940_2000 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396546)
-    Public Shared c_Ballastschacht_Endblech As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396570)
+    Public Shared c_Ballastschacht_L1300 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396378)
+    Public Shared c_Ballastschacht_L1381_1439 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396402)
+    Public Shared c_Ballastschacht_L1440_1500 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396426)
+    Public Shared c_Ballastschacht_L1501_1559 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396450)
+    Public Shared c_Ballastschacht_L1560_1620 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396474)
+    Public Shared c_Ballastschacht_L1621_1680 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396498)
+    Public Shared c_Ballastschacht_L1681_1740 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396522)
+    Public Shared c_Ballastschacht_L1940_2000 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396546)
+    Public Shared c_Ballastschacht_Endblech As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396570)
 
-    Public Shared c_Modulauflager_10_Grad_B780 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396594)
-    Public Shared c_Modulauflager_10_Grad_B940 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396618)
-    Public Shared c_Modulauflager_10_Grad_B1020 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396642)
+    Public Shared c_Modulauflager_10_Grad_B780 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396594)
+    Public Shared c_Modulauflager_10_Grad_B940 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396618)
+    Public Shared c_Modulauflager_10_Grad_B1020 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396642)
 
-    Public Shared c_Modulauflager_15_Grad_B780 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396666)
-    Public Shared c_Modulauflager_15_Grad_B940 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396690)
-    Public Shared c_Modulauflager_15_Grad_B1020 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396714)
+    Public Shared c_Modulauflager_15_Grad_B780 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396666)
+    Public Shared c_Modulauflager_15_Grad_B940 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396690)
+    Public Shared c_Modulauflager_15_Grad_B1020 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396714)
 
-    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B780 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396738)
-    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B940 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396762)
-    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B1020 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396786)
-    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B780 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396810)
-    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B940 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396834)
-    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B1020 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396858)
+    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B780 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396738)
+    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B940 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396762)
+    Public Shared c_AluGridPlus_Modulauflager_950_10_Grad_B1020 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396786)
+    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B780 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396810)
+    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B940 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396834)
+    Public Shared c_AluGridPlus_Modulauflager_950_15_Grad_B1020 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396858)
 
 
-    Public Shared c_ModulauflagerUnten_10_Grad As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396882)
-    Public Shared c_ModulauflagerUnten_15_Grad As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396906)
+    Public Shared c_ModulauflagerUnten_10_Grad As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396882)
+    Public Shared c_ModulauflagerUnten_15_Grad As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396906)
 
-    Public Shared c_AluGrid_FK_Modultragprofil_unten_14_Grad_950_mm As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396930)
-    Public Shared c_AluGrid_FK_Modultragprofil_unten_14_Grad_1100_mm As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396958)
+    Public Shared c_AluGrid_FK_Modultragprofil_unten_14_Grad_950_mm As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396930)
+    Public Shared c_AluGrid_FK_Modultragprofil_unten_14_Grad_1100_mm As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396958)
 
-    Public Shared c_AluGrid_FK_Modultragprofil_unten_9_Grad_950_mm As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396986)
-    Public Shared c_AluGrid_FK_Modultragprofil_unten_9_Grad_1100_mm As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397014)
+    Public Shared c_AluGrid_FK_Modultragprofil_unten_9_Grad_950_mm As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396986)
+    Public Shared c_AluGrid_FK_Modultragprofil_unten_9_Grad_1100_mm As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397014)
 
-    Public Shared c_Proklip_S_Kabelklip As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396022)
+    Public Shared c_Proklip_S_Kabelklip As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396022)
 
-    Public Shared c_AuflagenGummi As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396070)
-    Public Shared c_BautenSchutzmatte As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396094)
+    Public Shared c_AuflagenGummi As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396070)
+    Public Shared c_BautenSchutzmatte As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396094)
 
-    Public Shared c_BefestigungsKlammer As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396166)
-    Public Shared c_AluGrid_Zange_Vers_1 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396190)
-    Public Shared c_AluGrid_Werkzeug_Version_2 As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396214)
+    Public Shared c_BefestigungsKlammer As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396166)
+    Public Shared c_AluGrid_Zange_Vers_1 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396190)
+    Public Shared c_AluGrid_Werkzeug_Version_2 As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(396214)
 
-    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_DE As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397042)
-    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_GB As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397064)
-    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_IT As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397086)
+    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_DE As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397042)
+    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_GB As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397064)
+    Public Shared c_Bedienungsanleitung_AluGrid_Werkzeug_IT As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397086)
 
-    Public Shared c_Befestigungssklammer_Modultragprofil As String = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397108)
+    Public Shared c_Befestigungssklammer_Modultragprofil As String = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397108)
 
 #Region "Ballastschacht"
     ''' <summary>
@@ -302,11 +302,11 @@ sprung:
         Dim spr As String = sprache.Name
 
         Select Case spr
-            Case Global.Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(118302)
+            Case Global.r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(118302)
                 baareNum = c_Bedienungsanleitung_AluGrid_Werkzeug_DE
-            Case Global.Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(323218)
+            Case Global.r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(323218)
                 baareNum = c_Bedienungsanleitung_AluGrid_Werkzeug_GB
-            Case Global.Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(323232)
+            Case Global.r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(323232)
                 baareNum = c_Bedienungsanleitung_AluGrid_Werkzeug_IT
         End Select
 
@@ -365,39 +365,39 @@ sprung:
         ' bounds with =. From 40 to 49 they are taken in closed pairs. For example 40.5 gets the
         ' 40–41 clamp, while 39.5 matches none of these branches.
         If between(30, 30, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397132)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397132)
         ElseIf between(31, 31, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397156)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397156)
         ElseIf between(32, 32, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397180)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397180)
         ElseIf between(33, 33, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397204)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397204)
         ElseIf between(34, 34, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397228)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397228)
         ElseIf between(35, 35, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397252)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397252)
         ElseIf between(36, 36, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397276)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397276)
         ElseIf between(37, 37, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397300)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397300)
         ElseIf between(38, 38, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397324)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397324)
         ElseIf between(39, 39, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397348)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397348)
         ElseIf between(40, 41, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397372)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397372)
         ElseIf between(42, 43, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397396)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397396)
         ElseIf between(44, 45, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397420)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397420)
         ElseIf between(46, 47, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397444)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397444)
         ElseIf between(48, 49, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397468)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397468)
         ElseIf between(50, 50, Dicke_mm) Then
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397492)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397492)
         Else
-            mulk = Sprache.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397492)
+            mulk = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397492)
 
         End If
 

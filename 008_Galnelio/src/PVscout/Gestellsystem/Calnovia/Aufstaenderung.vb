@@ -9,6 +9,15 @@ Namespace PVscout.Gestellsystem.Calnovia
     Inherits BasisGestellCalnovia
     Implements IZweidimensionalesGestell
 
+#Region "Felder"
+    Private m_Stuetze As Global.Calnovia.Artikel.Stuetze
+    Private m_Holzschraube As Global.Calnovia.Artikel.Schraube
+    Private m_ModulTraegerSchienentyp As Global.Calnovia.Typ.Schienentyp
+    Private m_BodenSchienentyp As Global.Calnovia.Typ.Schienentyp
+    Private m_Aufstaenderungswinkel_Grad As Decimal
+    Private m_SonnenEinfallswinkel_Grad As Decimal
+#End Region
+
 #Region "properties"
 
     Public Property Stuetze As Global.Calnovia.Artikel.Stuetze

@@ -12,6 +12,11 @@ Partial Public Class AluGrid
     Inherits BasisGestellsystem
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
 
+    Private m_Berechnungen As Global.Calnovia.Montagesysteme.AluGrid.Berechnungen
+    Private m_isAluGridPlus As Boolean
+    Private m_BerechnenGrundtraegerVerbinder As Boolean
+    Private m_AnzahlGrundtraegerVerbinder As Integer
+
     Public Shared c_ArtNrProklip_S_Kabelklip As String = Global.Calnovia.Montagesysteme.c_ArtNrProklip_S_Kabelklip
     Public Shared c_ArtNrProklip_U_Kabelklip As String = Global.Calnovia.Montagesysteme.c_ArtNrProklip_U_Kabelklip
     ''' <summary>
