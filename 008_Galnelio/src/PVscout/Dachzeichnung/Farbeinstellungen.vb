@@ -5,18 +5,18 @@ Public Class Farbeinstellungen
 
     Public Sub New()
         With Me
-            .FlachdachOberflaeche = PVscout.Style.Color.Roof.getRoofAufstaenderungBackColor
-            .FlachdachUmrahmung = PVscout.Style.Color.Roof.getRoofRandAufstaenderungBackColor
-            .DachkonstruktionUnselektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            .DachkonstruktionumrahmungSelektiertFlachdach = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            .SchieneHintergrundFarbeFlachdach = PVscout.Style.Color.Roof.getRoofRailAufstaenderungBackColor
-            .FassadeOberflaeche = PVscout.Style.Color.Roof.getRoofAufstaenderungBackColor
-            .FassadeUmrandung = PVscout.Style.Color.Roof.getRoofRandAufstaenderungBackColor
-            .DachkonstruktionUnselektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            .DachkonstruktionumrahmungSelektiertFlachdach = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            .SchieneHintergrundFarbeFlachdach = PVscout.Style.Color.Roof.getRoofRailAufstaenderungBackColor
-            .ZiegelModulebene = PVscout.Style.Color.Roof.getRoofBackColor(False)
-            .DachUmrahmung_Modulebene = PVscout.Style.Color.Roof.getRoofRandBackColor
+            .FlachdachOberflaeche = Global.Style.Color.Roof.getRoofAufstaenderungBackColor
+            .FlachdachUmrahmung = Global.Style.Color.Roof.getRoofRandAufstaenderungBackColor
+            .DachkonstruktionUnselektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            .DachkonstruktionumrahmungSelektiertFlachdach = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            .SchieneHintergrundFarbeFlachdach = Global.Style.Color.Roof.getRoofRailAufstaenderungBackColor
+            .FassadeOberflaeche = Global.Style.Color.Roof.getRoofAufstaenderungBackColor
+            .FassadeUmrandung = Global.Style.Color.Roof.getRoofRandAufstaenderungBackColor
+            .DachkonstruktionUnselektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            .DachkonstruktionumrahmungSelektiertFlachdach = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            .SchieneHintergrundFarbeFlachdach = Global.Style.Color.Roof.getRoofRailAufstaenderungBackColor
+            .ZiegelModulebene = Global.Style.Color.Roof.getRoofBackColor(False)
+            .DachUmrahmung_Modulebene = Global.Style.Color.Roof.getRoofRandBackColor
             .DachkonstruktionumrahmungSelektiert = System.Drawing.Color.FromArgb(255, 227, 0, 0)
             .DacheindeckungUnselektiert = System.Drawing.Color.FromArgb(255, 227, 0, 0)
             .SchieneHintergrundFarbe = System.Drawing.Color.LightGray
@@ -78,22 +78,22 @@ Public Class Farbeinstellungen
         ' The flat-roof branch sets the unsuffixed selection and rail properties, not the
         ' Flachdach variants set in the constructor.
         If Galnelio.Typ.Dachart.Equals(p_Dachart, Galnelio.Typ.Dachart.FLACHDACH) Then
-            dasColor.FlachdachOberflaeche = PVscout.Style.Color.Roof.getRoofAufstaenderungBackColor()
-            dasColor.FlachdachUmrahmung = PVscout.Style.Color.Roof.getRoofRandAufstaenderungBackColor
-            dasColor.DachkonstruktionUnselektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            dasColor.DachkonstruktionumrahmungSelektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            dasColor.SchieneHintergrundFarbe = PVscout.Style.Color.Roof.getRoofRailAufstaenderungBackColor
+            dasColor.FlachdachOberflaeche = Global.Style.Color.Roof.getRoofAufstaenderungBackColor()
+            dasColor.FlachdachUmrahmung = Global.Style.Color.Roof.getRoofRandAufstaenderungBackColor
+            dasColor.DachkonstruktionUnselektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            dasColor.DachkonstruktionumrahmungSelektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            dasColor.SchieneHintergrundFarbe = Global.Style.Color.Roof.getRoofRailAufstaenderungBackColor
             dasColor.BuegelObenFarbe = System.Drawing.Color.Black
             dasColor.BuegelGlasFarbe = System.Drawing.Color.Pink
         ElseIf Galnelio.Typ.Dachart.Equals(p_Dachart, Galnelio.Typ.Dachart.FASSADE) Then
-            dasColor.FassadeOberflaeche = PVscout.Style.Color.Roof.getRoofAufstaenderungBackColor
-            dasColor.FassadeUmrandung = PVscout.Style.Color.Roof.getRoofRandAufstaenderungBackColor
-            dasColor.DachkonstruktionUnselektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            dasColor.DachkonstruktionumrahmungSelektiert = PVscout.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
-            dasColor.SchieneHintergrundFarbe = PVscout.Style.Color.Roof.getRoofRailAufstaenderungBackColor
+            dasColor.FassadeOberflaeche = Global.Style.Color.Roof.getRoofAufstaenderungBackColor
+            dasColor.FassadeUmrandung = Global.Style.Color.Roof.getRoofRandAufstaenderungBackColor
+            dasColor.DachkonstruktionUnselektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            dasColor.DachkonstruktionumrahmungSelektiert = Global.Style.Color.Roof.getRoofRafterAufstaenderungBackColor
+            dasColor.SchieneHintergrundFarbe = Global.Style.Color.Roof.getRoofRailAufstaenderungBackColor
         Else
-            dasColor.ZiegelModulebene = PVscout.Style.Color.Roof.getRoofBackColor(False)
-            dasColor.DachUmrahmung_Modulebene = PVscout.Style.Color.Roof.getRoofRandBackColor
+            dasColor.ZiegelModulebene = Global.Style.Color.Roof.getRoofBackColor(False)
+            dasColor.DachUmrahmung_Modulebene = Global.Style.Color.Roof.getRoofRandBackColor
             dasColor.DachkonstruktionumrahmungSelektiert = System.Drawing.Color.FromArgb(255, 227, 0, 0)
             dasColor.DacheindeckungUnselektiert = System.Drawing.Color.FromArgb(255, 227, 0, 0)
             dasColor.SchieneHintergrundFarbe = System.Drawing.Color.LightGray
@@ -129,8 +129,8 @@ Public Class Farbeinstellungen
 
         ' The background and the area outside the roof are set for every roof type, after the
         ' type-specific branch.
-        dasColor.Hintergrundfarbe = PVscout.Style.Color.Allgemein.getContentBackColor
-        dasColor.FarbeAusserhalbDesDaches = PVscout.Style.Color.Allgemein.getContentBackColor
+        dasColor.Hintergrundfarbe = Global.Style.Color.Allgemein.getContentBackColor
+        dasColor.FarbeAusserhalbDesDaches = Global.Style.Color.Allgemein.getContentBackColor
 
         Return dasColor
 
