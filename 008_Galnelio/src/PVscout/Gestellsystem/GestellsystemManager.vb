@@ -575,41 +575,41 @@ Namespace PVscout.Gestellsystem
             ' Returns a new, unconfigured object on every call, so callers never share one. A
             ' manufacturer without a Return here reaches the exception after the Select.
             Select Case hersteller
-                Case Galnelio.Typ.Hersteller.Galnelio
+                Case Hersteller.Galnelio
                     Return New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll()
-                Case Galnelio.Typ.Hersteller.Calnovia
+                Case Hersteller.Calnovia
                     Return New PVscout.BaseGestellsystem.Calnovia()
-                Case Galnelio.Typ.Hersteller.rallatix
+                Case Hersteller.rallatix
                     Return New PVscout.BaseGestellsystem.RallaTix()
-                Case Galnelio.Typ.Hersteller.Velterex
+                Case Hersteller.Velterex
                     Return New PVscout.BaseGestellsystem.Velterex()
-                Case Galnelio.Typ.Hersteller.Welvotia
+                Case Hersteller.Welvotia
                     Return New PVscout.BaseGestellsystem.Welvotia()
-                Case Galnelio.Typ.Hersteller.LANNELIA
+                Case Hersteller.LANNELIA
                     Return New PVscout.BaseGestellsystem.LANNELIA()
-                Case Galnelio.Typ.Hersteller.Lanvotra
+                Case Hersteller.Lanvotra
                     Return New PVscout.BaseGestellsystem.Lanvotra()
-                Case Galnelio.Typ.Hersteller.MiveTro
+                Case Hersteller.MiveTro
                     Return New PVscout.BaseGestellsystem.MiveTro()
-                Case Galnelio.Typ.Hersteller.IXRATEC
+                Case Hersteller.IXRATEC
                     Return New PVscout.BaseGestellsystem.IXRATEC()
-                Case Galnelio.Typ.Hersteller.welvinex
+                Case Hersteller.welvinex
                     Return New PVscout.BaseGestellsystem.welvinex()
-                Case Galnelio.Typ.Hersteller.SelraRio
+                Case Hersteller.SelraRio
                     Return New PVscout.BaseGestellsystem.SelraRio()
-                Case Galnelio.Typ.Hersteller.Obrotor
+                Case Hersteller.Obrotor
                     Return New PVscout.BaseGestellsystem.Obrotor()
-                Case Galnelio.Typ.Hersteller.Minovio
+                Case Hersteller.Minovio
                     Return New PVscout.BaseGestellsystem.Minovio()
-                Case Galnelio.Typ.Hersteller.Renvotro
+                Case Hersteller.Renvotro
                     Return New PVscout.BaseGestellsystem.Renvotro()
-                Case Galnelio.Typ.Hersteller.LANDANEX
+                Case Hersteller.LANDANEX
                     Return New PVscout.BaseGestellsystem.LANDANEX()
-                Case Galnelio.Typ.Hersteller.Fenrimex
+                Case Hersteller.Fenrimex
 
-                Case Galnelio.Typ.Hersteller.Zenlalio
+                Case Hersteller.Zenlalio
                     Return New PVscout.BaseGestellsystem.Zenlalio()
-                Case Galnelio.Typ.Hersteller.elmenia
+                Case Hersteller.elmenia
                     Return New PVscout.BaseGestellsystem.elmenia()
             End Select
             Throw New Exception("GestellsystemKlasse konnte nicht gefunden werden")
