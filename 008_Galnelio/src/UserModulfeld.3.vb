@@ -12,6 +12,11 @@ Partial Public Class UserModulfeld
     ''' </summary>
     Private myParentForm As Form
 
+    Public Sub New(ByVal p_ParentForm As Form)
+        InitializeComponent()
+        myParentForm = p_ParentForm
+    End Sub
+
     ''' <summary>
     ''' Places a field with a given number of modules per row and a given number of rows, either at
     ''' an offset from the element origin or at a corner.
