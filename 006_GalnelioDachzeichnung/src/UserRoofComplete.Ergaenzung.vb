@@ -87,10 +87,13 @@ Partial Public Class UserRoofComplete
     Public Property DachkonstruktionsTyp As Object
 
     ''' <summary>Die Dachneigung (Grad) aus den Daten der Zeichnung.</summary>
-    Public ReadOnly Property Dachneigung As Single
+    Public Property Dachneigung As Single
         Get
             Return Me.DatenZeichnung.DachNeigung_grad
         End Get
+        Set(ByVal value As Single)
+            Me.DatenZeichnung.DachNeigung_grad = CInt(value)
+        End Set
     End Property
 
     Public Sub Dachsicht_CalculateValues()
@@ -102,10 +105,13 @@ Partial Public Class UserRoofComplete
 
 
     ''' <summary>Die Gebaeudehoehe (mm) aus den Daten der Zeichnung.</summary>
-    Public ReadOnly Property Gebaeudehoehe As Single
+    Public Property Gebaeudehoehe As Single
         Get
             Return Me.DatenZeichnung.Gebaeudehoehe
         End Get
+        Set(ByVal value As Single)
+            Me.DatenZeichnung.Gebaeudehoehe = CInt(value)
+        End Set
     End Property
 
     Public Property GeneratorMontageGestell As Object
@@ -550,6 +556,12 @@ Partial Public Class UserRoofComplete
 #Region "Namen, unter denen das Programm das Dach anspricht"
     ''' <summary>Die Zeichenflaeche mit den Elementen des Daches.</summary>
     Public ReadOnly Property RoofElemente As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
+    Public ReadOnly Property RoofElements As RoofElemente
         Get
             Return Me.RoofElemente1
         End Get
