@@ -85,6 +85,37 @@ Namespace Galnelio.Artikel
             Return Beschreibung1.getArtikelText()
         End Function
 
+        ''' <summary>
+        ''' Der Text der zweiten Beschreibung in der aktuellen Sprache.
+        ''' </summary>
+        Public Overridable Function getBeschreibung2() As String
+            If Beschreibung2 Is Nothing Then Return String.Empty
+            Return Beschreibung2.getArtikelText()
+        End Function
+
+        Public Function getArtikelnummer() As String
+            Return Artikelnummer
+        End Function
+
+        ''' <summary>Die Artikelnummer (unter den Namen der Exporte und Masken).</summary>
+        Public Property ArtNr As String
+            Get
+                Return Artikelnummer
+            End Get
+            Set(value As String)
+                Artikelnummer = value
+            End Set
+        End Property
+
+        Public Property ArtikelNr As String
+            Get
+                Return Artikelnummer
+            End Get
+            Set(value As String)
+                Artikelnummer = value
+            End Set
+        End Property
+
         Public Overrides Function ToString() As String
             Return getBeschreibung1()
         End Function

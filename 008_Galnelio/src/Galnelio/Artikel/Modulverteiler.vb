@@ -67,6 +67,35 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Bezeichnung in den Sprachen (die erste Beschreibung).</summary>
+        Public Property Bezeichnung As Galnelio.Datentypen.ArtikelText
+            Get
+                Return Beschreibung1
+            End Get
+            Set(value As Galnelio.Datentypen.ArtikelText)
+                Beschreibung1 = value
+            End Set
+        End Property
+
+        ''' <summary>Anzahl der String-Eingänge (die Höchstzahl der Strings am Eingang).</summary>
+        Public Property anzahlEingaenge As Integer
+            Get
+                Return StranganzahlMax_Eingang
+            End Get
+            Set(value As Integer)
+                StranganzahlMax_Eingang = value
+            End Set
+        End Property
+
+        Public Property maxAnzahlEingaenge As Integer
+            Get
+                Return StranganzahlMax_Eingang
+            End Get
+            Set(value As Integer)
+                StranganzahlMax_Eingang = value
+            End Set
+        End Property
+
         Public Overrides Function Copy() As Object
             Return New Modulverteiler(Me)
         End Function

@@ -41,6 +41,35 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        Public Property ArtikelBezeichnung As Galnelio.Datentypen.ArtikelText
+            Get
+                Return Beschreibung1
+            End Get
+            Set(value As Galnelio.Datentypen.ArtikelText)
+                Beschreibung1 = value
+            End Set
+        End Property
+
+        ''' <summary>Länge in mm.</summary>
+        Public Property Laenge As Decimal
+            Get
+                Return Laenge_mm
+            End Get
+            Set(value As Decimal)
+                Laenge_mm = value
+            End Set
+        End Property
+
+        ''' <summary>Breite in mm.</summary>
+        Public Property Breite As Decimal
+            Get
+                Return Breite_mm
+            End Get
+            Set(value As Decimal)
+                Breite_mm = value
+            End Set
+        End Property
+
         ''' <summary>Typenbezeichnung des Herstellers.</summary>
         Public Property Typ As String
             Get
