@@ -71,7 +71,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Typenbezeichnung des Herstellers.</summary>
-        Public Property Typ As String
+        Public Property Typ As String Implements Galnelio.Interface.Elektrik.IPVModul.Typ
             Get
                 Return m_Typ
             End Get
@@ -81,7 +81,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Steckverbinder der Anschlussleitungen.</summary>
-        Public Property Anschluss As Galnelio.Typ.Anschluss
+        Public Property Anschluss As Galnelio.Typ.Anschluss Implements Galnelio.Interface.Elektrik.IPVModul.Anschluss
             Get
                 Return m_Anschluss
             End Get

@@ -84,7 +84,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Leerlaufspannung bei STC.</summary>
-        Public Property Uoc_V As Decimal
+        Public Property Uoc_V As Decimal Implements IPVModul.Uoc_V
             Get
                 Return m_Uoc_V
             End Get
@@ -94,7 +94,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Kurzschlussstrom bei STC.</summary>
-        Public Property Isc_A As Decimal
+        Public Property Isc_A As Decimal Implements IPVModul.Isc_A
             Get
                 Return m_Isc_A
             End Get
@@ -104,7 +104,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>MPP-Spannung bei STC.</summary>
-        Public Property Umpp_V As Decimal
+        Public Property Umpp_V As Decimal Implements IPVModul.Umpp_V
             Get
                 Return m_Umpp_V
             End Get
@@ -114,7 +114,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>MPP-Strom bei STC.</summary>
-        Public Property Impp_A As Decimal
+        Public Property Impp_A As Decimal Implements IPVModul.Impp_A
             Get
                 Return m_Impp_A
             End Get
@@ -297,7 +297,7 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public ReadOnly Property Nennleistung As Decimal
+        Public ReadOnly Property Nennleistung As Decimal Implements IPVModul.Nennleistung
             Get
                 Return Pmpp_W
             End Get
@@ -331,7 +331,7 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public ReadOnly Property Flaeche_qm As Decimal
+        Public ReadOnly Property Flaeche_qm As Decimal Implements IPVModul.Flaeche_qm
             Get
                 Return Flaeche_m2
             End Get

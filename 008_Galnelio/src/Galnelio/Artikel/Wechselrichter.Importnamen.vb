@@ -46,7 +46,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>AC-Nennleistung in W (VA).</summary>
-        Public Property NennleistungAC As Decimal
+        Public Property NennleistungAC As Decimal Implements Galnelio.Interface.Elektrik.IWechselrichter.NennleistungAC
             Get
                 Return PacNenn_VA
             End Get

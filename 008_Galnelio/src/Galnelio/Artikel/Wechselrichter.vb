@@ -158,7 +158,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>DC-Nennleistung.</summary>
-        Public Property PdcNenn_W As Decimal
+        Public Property PdcNenn_W As Decimal Implements IWechselrichter.PdcNenn_W
             Get
                 Return m_PdcNenn_W
             End Get
@@ -185,7 +185,7 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
-        Public Property EtaEuro_Absolute As Decimal
+        Public Property EtaEuro_Absolute As Decimal Implements IWechselrichter.EtaEuro_Absolute
             Get
                 Return m_EtaEuro_Absolute
             End Get
@@ -310,7 +310,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Artikelnummern der Speicher, die mit dem Wechselrichter kombiniert werden können.</summary>
-        Public Property KombinierbarePvSpeicher As List(Of String)
+        Public Property KombinierbarePvSpeicher As List(Of String) Implements IWechselrichter.KombinierbarePvSpeicher
             Get
                 Return m_KombinierbarePvSpeicher
             End Get

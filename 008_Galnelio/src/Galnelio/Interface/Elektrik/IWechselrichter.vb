@@ -9,6 +9,10 @@ Namespace Galnelio.Interface.Elektrik
         ReadOnly Property UmppMax_V As Decimal
         ReadOnly Property PacNenn_VA As Decimal
         ReadOnly Property PacMax_VA As Decimal
+        ReadOnly Property PdcNenn_W As Decimal
+        ReadOnly Property NennleistungAC As Decimal
+        ReadOnly Property EtaEuro_Absolute As Decimal
+        Property KombinierbarePvSpeicher As List(Of String)
         ReadOnly Property AnzahlMppTracker As Integer
         ReadOnly Property AnzahlEinspeisephasen As Integer
         ReadOnly Property ListMPPTracker As List(Of IMPPTracker)
