@@ -93,6 +93,16 @@ Namespace Galnelio.Artikel
             Return Beschreibung2.getArtikelText()
         End Function
 
+        ''' <summary>Ob der Artikel lieferbar ist.</summary>
+        Public Property Verfuegbar As Boolean
+            Get
+                Return ArtikelIstVerfuegbar
+            End Get
+            Set(value As Boolean)
+                ArtikelIstVerfuegbar = value
+            End Set
+        End Property
+
         Public Function getArtikelnummer() As String
             Return Artikelnummer
         End Function

@@ -25,6 +25,7 @@ Namespace Galnelio.Artikel
                 m_StranganzahlMax = p_Freischalter.m_StranganzahlMax
                 m_StranganzahlMax_Eingang = p_Freischalter.m_StranganzahlMax_Eingang
                 m_StranganzahlMax_Ausgang = p_Freischalter.m_StranganzahlMax_Ausgang
+                DCAnschluss = p_Freischalter.DCAnschluss
             End If
         End Sub
 
@@ -58,6 +59,9 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Steckverbinder der DC-Anschlüsse.</summary>
+        Public Property DCAnschluss As Galnelio.Typ.Anschluss = Galnelio.Typ.Anschluss.UNBEKANNT
+
         Public Overrides Function Copy() As Object
             Return New Freischalter(Me)
         End Function
@@ -67,6 +71,9 @@ Namespace Galnelio.Artikel
                 Case "StranganzahlMax" : m_StranganzahlMax = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "DCAnschluss"
+                    DCAnschluss = New Galnelio.Typ.Anschluss
+                    DCAnschluss.ReadXml(p_reader)
                 Case Else
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
@@ -78,6 +85,11 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StranganzahlMax", XmlConvert.ToString(m_StranganzahlMax))
             p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
             p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
+            If DCAnschluss IsNot Nothing Then
+                p_writer.WriteStartElement("DCAnschluss")
+                DCAnschluss.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
         End Sub
 
     End Class

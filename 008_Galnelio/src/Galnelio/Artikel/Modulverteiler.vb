@@ -24,6 +24,7 @@ Namespace Galnelio.Artikel
                 m_StranganzahlMax_Eingang = p_Modulverteiler.m_StranganzahlMax_Eingang
                 m_StranganzahlMax_Ausgang = p_Modulverteiler.m_StranganzahlMax_Ausgang
                 m_StrangSicherung = p_Modulverteiler.m_StrangSicherung
+                DCAnschluss = p_Modulverteiler.DCAnschluss
             End If
         End Sub
 
@@ -96,6 +97,9 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Steckverbinder der DC-Anschlüsse.</summary>
+        Public Property DCAnschluss As Galnelio.Typ.Anschluss = Galnelio.Typ.Anschluss.UNBEKANNT
+
         Public Overrides Function Copy() As Object
             Return New Modulverteiler(Me)
         End Function
@@ -106,6 +110,9 @@ Namespace Galnelio.Artikel
                 Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StrangSicherung" : m_StrangSicherung = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "DCAnschluss"
+                    DCAnschluss = New Galnelio.Typ.Anschluss
+                    DCAnschluss.ReadXml(p_reader)
                 Case Else
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
@@ -118,6 +125,11 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
             p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
             p_writer.WriteElementString("StrangSicherung", XmlConvert.ToString(m_StrangSicherung))
+            If DCAnschluss IsNot Nothing Then
+                p_writer.WriteStartElement("DCAnschluss")
+                DCAnschluss.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
         End Sub
 
     End Class

@@ -248,6 +248,10 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        Public Function getName() As String
+            Return Name
+        End Function
+
         ''' <summary>Kopiert die Werte, die nur unter den Importnamen stehen.</summary>
         Private Sub kopiereImportwerte(ByVal p_PvSpeicher As PvSpeicher)
             m_Typbezeichnung = p_PvSpeicher.m_Typbezeichnung

@@ -472,6 +472,41 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        Public Function getName() As String
+            Return Bezeichnung
+        End Function
+
+        ''' <summary>AC-Nennleistung in W.</summary>
+        Public Function getNennleistung_W() As Decimal
+            Return PacNenn_VA
+        End Function
+
+        ''' <summary>Maximale AC-Leistung in W.</summary>
+        Public Function getMaxLeistungAC_W() As Decimal
+            Return PacMax_VA
+        End Function
+
+        ''' <summary>DC-Nennleistung in W (die Obergrenze, nach der die Filter den Bereich setzen).</summary>
+        Public ReadOnly Property DCNennleistungMax As Decimal
+            Get
+                Return PdcNenn_W
+            End Get
+        End Property
+
+        ''' <summary>AC-Nennleistung in W (die Obergrenze, nach der die Filter den Bereich setzen).</summary>
+        Public ReadOnly Property ACNennleistungsbereichMax As Decimal
+            Get
+                Return PacNenn_VA
+            End Get
+        End Property
+
+        ''' <summary>Anzahl der Phasen, auf denen der Wechselrichter ins Netz einspeist.</summary>
+        Public ReadOnly Property maxPpub As Integer
+            Get
+                Return AnzahlEinspeisephasen
+            End Get
+        End Property
+
         ''' <summary>Der Text der ersten Beschreibung.</summary>
         Public ReadOnly Property Beschreibung As String
             Get
