@@ -41,8 +41,37 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        Public Property ArtikelBezeichnung As Galnelio.Datentypen.ArtikelText
+            Get
+                Return Beschreibung1
+            End Get
+            Set(value As Galnelio.Datentypen.ArtikelText)
+                Beschreibung1 = value
+            End Set
+        End Property
+
+        ''' <summary>Länge in mm.</summary>
+        Public Property Laenge As Decimal
+            Get
+                Return Laenge_mm
+            End Get
+            Set(value As Decimal)
+                Laenge_mm = value
+            End Set
+        End Property
+
+        ''' <summary>Breite in mm.</summary>
+        Public Property Breite As Decimal
+            Get
+                Return Breite_mm
+            End Get
+            Set(value As Decimal)
+                Breite_mm = value
+            End Set
+        End Property
+
         ''' <summary>Typenbezeichnung des Herstellers.</summary>
-        Public Property Typ As String
+        Public Property Typ As String Implements Galnelio.Interface.Elektrik.IPVModul.Typ
             Get
                 Return m_Typ
             End Get
@@ -52,7 +81,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Steckverbinder der Anschlussleitungen.</summary>
-        Public Property Anschluss As Galnelio.Typ.Anschluss
+        Public Property Anschluss As Galnelio.Typ.Anschluss Implements Galnelio.Interface.Elektrik.IPVModul.Anschluss
             Get
                 Return m_Anschluss
             End Get
