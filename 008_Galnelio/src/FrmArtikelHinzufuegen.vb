@@ -56,6 +56,22 @@ Partial Public Class FrmArtikelHinzufuegen
 
     End Sub
 
+    ''' <summary>
+    ''' Der Dialog über p_Parent: p_addArtikel legt einen gewählten Artikel in den Warenkorb,
+    ''' p_HoleArtikel holt die Artikel einer Produktgruppe, p_fehlermeldung ist die Meldung ohne Stückliste.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As Form, ByVal p_Title As String, ByVal p_addArtikel As addArtikelHinzufuegen, ByVal p_HoleArtikel As HoleArtikel, ByVal p_fehlermeldung As Galnelio.Controls.StatusMonitor.Objekt)
+        MyBase.New(p_Parent, p_Title)
+
+        InitializeComponent()
+
+        m_addArtikel = p_addArtikel
+        m_getArtikelMitArtikelGruppe = p_HoleArtikel
+        m_fehlermeldung = p_fehlermeldung
+        initSucheUndFilterHandler()
+
+    End Sub
+
 #End Region
 
 #End Region

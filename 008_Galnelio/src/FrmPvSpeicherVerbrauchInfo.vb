@@ -2,6 +2,15 @@ Imports Galnelio.Auslegung
 
 Public Class FrmPvSpeicherVerbrauchInfo
 
+    ''' <summary>
+    ''' Zeigt Verbrauch und (mit p_Akku) Speicher der Auslegung p_Kombination über dem Fenster p_Parent.
+    ''' </summary>
+    Public Sub New(ByVal p_Kombination As Kombination.Data, ByVal p_Akku As Boolean, ByVal p_Parent As Form)
+        InitializeComponent()
+        Me.Owner = p_Parent
+        schreibeWerte(p_Kombination, p_Akku)
+    End Sub
+
 #Region "Methoden"
 
     ''' <summary>

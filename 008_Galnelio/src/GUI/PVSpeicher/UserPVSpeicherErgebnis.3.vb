@@ -106,7 +106,7 @@ Namespace GUI.PVSpeicher
             Dim frmDiagramm As Frm.Diagram.FrmErtragsDiagram
             frmDiagramm = New Frm.Diagram.FrmErtragsDiagram(Me.FindForm, Galnelio.Controls.StatusMonitor.Message.TITLEDIAGRAMFORM.GT)
 
-            ' The image is sized from pbDiagramm before the dialog is shown. Each click builds a
+            ' The image is sized from pbDiagram before the dialog is shown. Each click builds a
             ' new modal form; none is kept.
             frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)("")
             frmDiagramm.ShowDialog()
@@ -122,7 +122,7 @@ Namespace GUI.PVSpeicher
             If (lx Is Nothing) OrElse lx.IsDisposed Then
                 lx = New Frm.Diagram.FrmErtragsDiagram(Me.FindForm, Galnelio.Controls.StatusMonitor.Message.TITLEDIAGRAMFORM.CG)
                 ' The size is set before the image is built, because the image is drawn from
-                ' pbDiagramm's size.
+                ' pbDiagram's size.
                 lx.Width = 400
                 lx.Height = 600
                 lx.pbDiagram.BackgroundImageLayout = ImageLayout.Center
