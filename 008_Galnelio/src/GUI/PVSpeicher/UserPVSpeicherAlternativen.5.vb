@@ -85,7 +85,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 ' m_index to its position plus one and m_indexStart to its position. Example:
                 ' current at position 2 gives m_index = 2, m_indexStart = 1. Current first leaves
                 ' both unchanged; current not found ends with m_index equal to the count.
-                For Each kombi As Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
+                For Each kombi As Galnelio.Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
 
                     If kombi <> p_aktuelleKombination Then
 
@@ -118,27 +118,27 @@ Partial Public Class UserPVSpeicherAlternativen
                 Me.m_maxIndex = Me.m_KombinationMitAkkuList.getKombinationen.Count
 
                 Me.labPR.GroupingActive = True
-                Me.labPR.Value = CStr(Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
+                Me.labPR.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
 
                 Me.labGesamtLeistung.GroupingActive = True
                 ' The yield is divided by 1000 before display, e.g. 12500 shows as 12.5.
-                Me.labGesamtLeistung.Value = CStr(Auslegung.Kombination.getErtraege(Me.m_KombinationMitAkkuList.Item(Me.m_index), False) / 1000)
+                Me.labGesamtLeistung.Value = CStr(Galnelio.Auslegung.Kombination.getErtraege(Me.m_KombinationMitAkkuList.Item(Me.m_index), False) / 1000)
 
                 Me.labLeistungsverhaeltnis.GroupingActive = True
 
                 Dim versorgungsgrad As Decimal
                 versorgungsgrad = ModPVscout.g_projekt.Versorgungsgrad
 
-                Me.labLeistungsverhaeltnis.Value = CStr(Auslegung.Kombination.getLeistungsverhaeltnis(Me.m_KombinationMitAkkuList.Item(Me.m_index), True, True, CDbl(versorgungsgrad)))
+                Me.labLeistungsverhaeltnis.Value = CStr(Galnelio.Auslegung.Kombination.getLeistungsverhaeltnis(Me.m_KombinationMitAkkuList.Item(Me.m_index), True, True, CDbl(versorgungsgrad)))
 
                 Me.labSpezErtrag.GroupingActive = True
-                Me.labSpezErtrag.Value = CStr(Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
+                Me.labSpezErtrag.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
 
                 Me.labAnzahlWR.GroupingActive = True
-                Me.labAnzahlWR.Value = CStr(Auslegung.Kombination.getAnzahlWechselrichter(Me.m_KombinationMitAkkuList.Item(Me.m_index)))
+                Me.labAnzahlWR.Value = CStr(Galnelio.Auslegung.Kombination.getAnzahlWechselrichter(Me.m_KombinationMitAkkuList.Item(Me.m_index)))
 
                 Me.labAnzahlModule.GroupingActive = True
-                Me.labAnzahlModule.Value = CStr(Auslegung.Kombination.getAnzahlModule(Me.m_KombinationMitAkkuList.Item(Me.m_index), False))
+                Me.labAnzahlModule.Value = CStr(Galnelio.Auslegung.Kombination.getAnzahlModule(Me.m_KombinationMitAkkuList.Item(Me.m_index), False))
 
                 ' The diagram button is only shown here, never hidden; only the reset branch hides
                 ' it.
@@ -147,7 +147,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 End If
 
                 Me.labPhasenschieflast.GroupingActive = True
-                Me.labPhasenschieflast.Value = CStr(Auslegung.Kombination.getPhasenschieflast_kVA(Me.m_KombinationMitAkkuList.Item(Me.m_index), True) / 1000)
+                Me.labPhasenschieflast.Value = CStr(Galnelio.Auslegung.Kombination.getPhasenschieflast_kVA(Me.m_KombinationMitAkkuList.Item(Me.m_index), True) / 1000)
 
                 Me.btnAkkuPie.Refresh()
 

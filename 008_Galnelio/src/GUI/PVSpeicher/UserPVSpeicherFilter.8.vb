@@ -40,7 +40,7 @@ Partial Public Class UserPVSpeicherFilter
         Dim DB As Galnelio.Typ.Datenbank
         DB = Galnelio.Typ.Datenbank.ALLE
 
-        Dim pvSpeicherFilter As PVGenerator.FilterPVSpeicher = Nothing
+        Dim pvSpeicherFilter As Galnelio.PVGenerator.FilterPVSpeicher = Nothing
 
 
         Dim Land As Laenderfreigabe.Land
@@ -67,7 +67,7 @@ Partial Public Class UserPVSpeicherFilter
 
         Try
             If (checkRoPvSpeicher.Checked) Then
-                pvSpeicherFilter = New PVGenerator.FilterPVSpeicher
+                pvSpeicherFilter = New Galnelio.PVGenerator.FilterPVSpeicher
                 pvSpeicherFilter.Roseffekt = True
                 ' Ticking cbDeaktiviereRoEffekt overrides the True set just above.
                 If (cbDeaktiviereRoEffekt.Checked) Then
@@ -91,7 +91,7 @@ Partial Public Class UserPVSpeicherFilter
                 Next
 
             Else
-                pvSpeicherFilter = New PVGenerator.FilterPVSpeicher(CStr(SpeicherTyp),
+                pvSpeicherFilter = New Galnelio.PVGenerator.FilterPVSpeicher(CStr(SpeicherTyp),
                                                                     textBoxKapazitaetVon.getValueAsDecimal(0),
                                                                     textBoxKapazitaetBis.getValueAsDecimal(0),
                                                                     checkAc.Checked, CBool(IIf(CType(comboMinimal.SelectedItem, Galnelio.Typ.Base) = Galnelio.Typ.Entscheidung.JA, True, False)),
@@ -114,7 +114,7 @@ Partial Public Class UserPVSpeicherFilter
         ' If building the filter throws, or no branch produced one, an unconfigured default filter
         ' is returned, so callers never receive Nothing.
         If pvSpeicherFilter Is Nothing Then
-            Return New PVGenerator.FilterPVSpeicher()
+            Return New Galnelio.PVGenerator.FilterPVSpeicher()
         End If
         Return pvSpeicherFilter
 

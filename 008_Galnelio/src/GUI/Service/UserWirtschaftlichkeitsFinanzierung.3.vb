@@ -21,14 +21,14 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             If m_Credits(creditIndex).Kreditkondition IsNot Nothing Then
                 comboBox.Items.Clear()
                 ' Unnamed variants get no entry, so list positions and combo indexes can differ.
-                For i As Integer = 0 To DirectCast(m_Credits(creditIndex).Kreditkondition, Konverter.Kreditkondition).VariantenListe.Count - 1
+                For i As Integer = 0 To DirectCast(m_Credits(creditIndex).Kreditkondition, Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition).VariantenListe.Count - 1
                     Dim index As Integer
-                    If String.IsNullOrEmpty(DirectCast(m_Credits(creditIndex).Kreditkondition, Konverter.Kreditkondition).VariantenListe(i).Bezeichnung) Then
+                    If String.IsNullOrEmpty(DirectCast(m_Credits(creditIndex).Kreditkondition, Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition).VariantenListe(i).Bezeichnung) Then
                         ' If an unnamed variant is the stored one, the first entry is selected
                         ' instead.
                         index = 0
                     Else
-                        index = comboBox.Items.Add(DirectCast(m_Credits(creditIndex).Kreditkondition, Konverter.Kreditkondition).VariantenListe(i).Bezeichnung)
+                        index = comboBox.Items.Add(DirectCast(m_Credits(creditIndex).Kreditkondition, Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition).VariantenListe(i).Bezeichnung)
                     End If
                     Try
                         If m_Credits(creditIndex) IsNot Nothing Then
@@ -52,7 +52,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
     Private Sub InitComboBoxYear(creditIndex As Integer, ByRef comboBox As Galnelio.Controls.ComboBox)
         comboBox.Items.Clear()
-        Dim projekt As Konverter.Projekt = m_Projekt.Wirtschaftlichkeit
+        Dim projekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt = m_Projekt.Wirtschaftlichkeit
         ' The items are the years 1 to Laufzeit, while Startjahr is a zero-based index. With
         ' Laufzeit 20, a Startjahr of 3 shows year 4.
         For i As Integer = 0 To CInt(projekt.Laufzeit) - 1
