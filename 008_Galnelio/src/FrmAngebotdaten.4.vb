@@ -162,20 +162,20 @@ Partial Public Class FrmAngebotdaten
 
             ' A missing central folder is created empty, so the copy below leaves the local files
             ' as they are.
-            If Not IO.Directory.Exists(centralDBPath) Then
-                IO.Directory.CreateDirectory(centralDBPath)
+            If Not System.IO.Directory.Exists(centralDBPath) Then
+                System.IO.Directory.CreateDirectory(centralDBPath)
             End If
 
             Dim localDBPath = CStr(ModPVscout.g_SettingsApplication.getPath() & Language.get_String(73752))
 
-            If Not IO.Directory.Exists(localDBPath) Then
-                IO.Directory.CreateDirectory(localDBPath)
+            If Not System.IO.Directory.Exists(localDBPath) Then
+                System.IO.Directory.CreateDirectory(localDBPath)
             End If
 
             ' The tick count gives each backup its own folder.
             Dim backupDBPath = CStr(ModPVscout.g_SettingsApplication.getPath() & "Galnelio_V" & DateTime.Now.Ticks.ToString() & Language.get_String(73746))
 
-            IO.Directory.CreateDirectory(backupDBPath)
+            System.IO.Directory.CreateDirectory(backupDBPath)
 
             ' The backup is taken before the central copy overwrites local files. Local files that
             ' the central folder lacks are kept.

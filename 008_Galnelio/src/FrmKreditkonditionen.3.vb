@@ -45,7 +45,7 @@ Partial Public Class FrmKreditkonditionen
         tbBindungsdauer.Value = m_listeKonditionen(m_SelectedConditionIndex).Bindungsdauer
 
         'annuitätsdarlehen
-        If m_listeKonditionen(m_SelectedConditionIndex).Tilgungsart = Tilgungsart.Annuitaet Then
+        If m_listeKonditionen(m_SelectedConditionIndex).Tilgungsart = Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Annuitaet Then
             ' Index 0 is the annuity loan, matching the item order in InitComboTilgungsart. Any
             ' other type shows index 1, and saving turns it into Rate.
             Me.cboTypKredit.SelectedIndex = 0

@@ -57,7 +57,7 @@ Partial Public Class UserPVSpeicherAlternativen
         Dim lfdNr As Integer
         Dim vListe As List(Of String)
         Dim index_kombi As Integer
-        Dim lControl As Label
+        Dim lControl As Galnelio.Controls.Label
         Dim lvItem As ListViewItem
         Dim auslastung As Double
         Dim anzahl As Integer
@@ -109,7 +109,7 @@ Partial Public Class UserPVSpeicherAlternativen
 
                     ' Module der Verschaltungen
                     modulListe = String.Empty
-                    For Each versch As Verschaltung In Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getVerschaltungen(False)
+                    For Each versch As Galnelio.Auslegung.Verschaltung In Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getVerschaltungen(False)
                         If modulListe <> String.Empty Then
                             modulListe &= ", "
                         End If
@@ -140,7 +140,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 End With
 
                 ' Control needed to show the data
-                lControl = New Label
+                lControl = New Galnelio.Controls.Label
                 lControl.Font = Me.liv_Results_WithBat.Font
                 lControl.BackColor = Me.liv_Results_WithBat.BackColor
                 lControl.ForeColor = Me.liv_Results_WithBat.ForeColor

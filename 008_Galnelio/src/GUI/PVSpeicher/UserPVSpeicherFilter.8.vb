@@ -79,7 +79,7 @@ Partial Public Class UserPVSpeicherFilter
                 ' combination that list combinable storage. Each qualifying connection adds its
                 ' manufacturer, so names can repeat. The capacity, type and other criteria are not
                 ' set here.
-                For Each k As Verschaltung In CType(g_projekt.kombination(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
+                For Each k As Galnelio.Auslegung.Verschaltung In CType(g_projekt.kombination(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
                     If (CType(k.Wechselrichter, IWechselrichter).KombinierbarePvSpeicher Is Nothing) Then
                         Continue For
                     End If
