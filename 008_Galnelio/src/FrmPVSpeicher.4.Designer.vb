@@ -1,5 +1,5 @@
 Partial Public Class FrmPVSpeicher
-    Inherits Galnelio.Forms.FrmDatabase
+    Inherits FrmDatabase
 
     Friend Shadows WithEvents pOverview As System.Windows.Forms.Panel
     Friend Shadows WithEvents pEdit As System.Windows.Forms.Panel

@@ -12,9 +12,8 @@ Imports Galnelio.Lastberechnung
 
 #End Region
 
-Namespace PVScout
 Partial Public Class FrmPVSpeicher
-    Inherits Galnelio.Forms.FrmDatabase
+    Inherits FrmDatabase
 
 
     Private Sub lv_WRKompatiblitaet_ItemCheckd(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
@@ -143,4 +142,3 @@ Partial Public Class FrmPVSpeicher
 
 
 End Class
-End Namespace
