@@ -39,78 +39,78 @@ Partial Public Class FrmProgrammSetting
         If p_wartungsgang IsNot Nothing Then
             w_Wartungsgang = p_wartungsgang
 
-            Me.cbWartungsgangHorizontal.Checked = w_Wartungsgang.HorizontalAktiv
+            Me.cbDachzeichnungWartungGangXAktiv.Checked = w_Wartungsgang.istXAktiv
             ' Widths and distances are held in millimetres and shown in metres, e.g. 1200 becomes
             ' 1.2. CStr uses the current culture, so a German system shows "1,2".
-            Me.tbxWartungsgangHorizontalBreite.Text = CStr(w_Wartungsgang.HorizontalBreite / 1000)
+            Me.tbDachzeichnungWartungsgangBreiteX_m.Text = CStr(w_Wartungsgang.xBreite_mm / 1000)
             ' Checked is assigned first so that each text box is enabled exactly when its walkway
             ' direction is active.
-            Me.tbxWartungsgangHorizontalBreite.Enabled = Me.cbWartungsgangHorizontal.Checked
-            Me.tbxWartungsgangHorizontalAbstand.Text = CStr(w_Wartungsgang.HorizontalAbstand / 1000)
-            Me.tbxWartungsgangHorizontalAbstand.Enabled = Me.cbWartungsgangHorizontal.Checked
+            Me.tbDachzeichnungWartungsgangBreiteX_m.Enabled = Me.cbDachzeichnungWartungGangXAktiv.Checked
+            Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Text = CStr(w_Wartungsgang.XAbstandBeginnNach_mm / 1000)
+            Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Enabled = Me.cbDachzeichnungWartungGangXAktiv.Checked
 
-            Me.cbWartungsgangVertikal.Checked = w_Wartungsgang.VertikalAktiv
-            Me.tbxWartungsgangVertikalBreite.Text = CStr(w_Wartungsgang.VertikalBreite / 1000)
-            Me.tbxWartungsgangVertikalBreite.Enabled = Me.cbWartungsgangVertikal.Checked
-            Me.tbxWartungsgangVertikalAbstand.Text = CStr(w_Wartungsgang.VertikalAbstand / 1000)
-            Me.tbxWartungsgangVertikalAbstand.Enabled = Me.cbWartungsgangVertikal.Checked
+            Me.cbDachzeichnungWartungGangYAktiv.Checked = w_Wartungsgang.istYAktiv
+            Me.tbDachzeichnungWartungsgangBreiteY_m.Text = CStr(w_Wartungsgang.yBreite_mm / 1000)
+            Me.tbDachzeichnungWartungsgangBreiteY_m.Enabled = Me.cbDachzeichnungWartungGangYAktiv.Checked
+            Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Text = CStr(w_Wartungsgang.YAbstandBeginnNach_mm / 1000)
+            Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Enabled = Me.cbDachzeichnungWartungGangYAktiv.Checked
 
             w_Wartungsgang = Nothing
         Else
             ' Without a walkway object both directions are shown as inactive with empty, disabled
             ' fields.
-            Me.cbWartungsgangHorizontal.Checked = False
-            Me.tbxWartungsgangHorizontalBreite.Text = ""
-            Me.tbxWartungsgangHorizontalBreite.Enabled = False
-            Me.tbxWartungsgangHorizontalAbstand.Text = ""
-            Me.tbxWartungsgangHorizontalAbstand.Enabled = False
+            Me.cbDachzeichnungWartungGangXAktiv.Checked = False
+            Me.tbDachzeichnungWartungsgangBreiteX_m.Text = ""
+            Me.tbDachzeichnungWartungsgangBreiteX_m.Enabled = False
+            Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Text = ""
+            Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Enabled = False
 
-            Me.cbWartungsgangVertikal.Checked = False
-            Me.tbxWartungsgangVertikalBreite.Text = ""
-            Me.tbxWartungsgangVertikalBreite.Enabled = False
-            Me.tbxWartungsgangVertikalAbstand.Text = ""
-            Me.tbxWartungsgangVertikalAbstand.Enabled = False
+            Me.cbDachzeichnungWartungGangYAktiv.Checked = False
+            Me.tbDachzeichnungWartungsgangBreiteY_m.Text = ""
+            Me.tbDachzeichnungWartungsgangBreiteY_m.Enabled = False
+            Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Text = ""
+            Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Enabled = False
         End If
 
-        Me.cbxVerwendeTexturFuerSchraegdach.Checked = p_TexturVerwendenSchraegdach
+        Me.chkTexturVerwendenSchraegdach.Checked = p_TexturVerwendenSchraegdach
         ' The built-in slope texture is recognized by its Tag matching the resource's Tag.
         ' p_TexturSchraegdach must not be Nothing, since .Tag is read here. If both Tags are
         ' Nothing, Object.Equals returns True and the passed image is shown as the built-in
         ' texture.
         If Object.Equals(p_TexturSchraegdach.Tag, My.Resources.TexturSchraegdach.Tag) Then
-            Me.pbxTexturFuerSchraegdach.Image = p_TexturSchraegdach
-            Me.pbxEigeneTexturSchraegdach.Visible = False
-            Me.pbxEigeneTexturSchraegdach.Image = Nothing
+            Me.picSchraegdach.Image = p_TexturSchraegdach
+            Me.picTexturBenutzerSchraegdach.Visible = False
+            Me.picTexturBenutzerSchraegdach.Image = Nothing
         Else
             ' For a custom texture, the standard box keeps showing the built-in resource and the
             ' custom image goes to the second picture box, which only becomes visible in this
             ' case.
-            Me.pbxTexturFuerSchraegdach.Image = My.Resources.TexturSchraegdach
-            Me.pbxEigeneTexturSchraegdach.Image = p_TexturSchraegdach
-            Me.pbxEigeneTexturSchraegdach.Visible = True
-            Me.pbxEigeneTexturSchraegdach.Refresh()
+            Me.picSchraegdach.Image = My.Resources.TexturSchraegdach
+            Me.picTexturBenutzerSchraegdach.Image = p_TexturSchraegdach
+            Me.picTexturBenutzerSchraegdach.Visible = True
+            Me.picTexturBenutzerSchraegdach.Refresh()
         End If
 
         ' The flat roof controls are only filled when FlachdachVerfuegbar() is true. Otherwise
         ' they keep their current state and p_TexturFlachdach is never read, so it may then be
         ' Nothing.
         If FlachdachVerfuegbar() Then
-            Me.cbxVerwendeTexturFuerFlachdach.Checked = p_TexturVerwendenFlachdach
+            Me.chkTexturVerwendenFlachdach.Checked = p_TexturVerwendenFlachdach
             If Object.Equals(p_TexturFlachdach.Tag, My.Resources.TexturFlachdach.Tag) Then
-                Me.pbxTexturFuerFlachdach.Image = p_TexturFlachdach
-                Me.pbxEigeneTexturFlachdach.Visible = False
-                Me.pbxEigeneTexturFlachdach.Image = Nothing
+                Me.picFlachdach.Image = p_TexturFlachdach
+                Me.picTexturBenutzerFlachdach.Visible = False
+                Me.picTexturBenutzerFlachdach.Image = Nothing
             Else
-                Me.pbxTexturFuerFlachdach.Image = My.Resources.TexturSchraegdach
-                Me.pbxEigeneTexturFlachdach.Image = p_TexturFlachdach
-                Me.pbxEigeneTexturFlachdach.Visible = True
-                Me.pbxEigeneTexturFlachdach.Refresh()
+                Me.picFlachdach.Image = My.Resources.TexturSchraegdach
+                Me.picTexturBenutzerFlachdach.Image = p_TexturFlachdach
+                Me.picTexturBenutzerFlachdach.Visible = True
+                Me.picTexturBenutzerFlachdach.Refresh()
             End If
         End If
 
         Dim w_ToolTip As ToolTip = New ToolTip()
-        w_ToolTip.SetToolTip(Me.btnTexturSchraegdachWaehlen, Uebersetzen(""))
-        w_ToolTip.SetToolTip(Me.btnTexturFlachdachWaehlen, Uebersetzen(""))
+        w_ToolTip.SetToolTip(Me.buBenTexSchraegDurchsuchen, Uebersetzen(""))
+        w_ToolTip.SetToolTip(Me.buBenTexFlachDurchsuchen, Uebersetzen(""))
 
     End Sub
 
@@ -130,16 +130,16 @@ Partial Public Class FrmProgrammSetting
 
         ' The degree values are written via CStr and so use the current culture's decimal
         ' separator.
-        Me.numVerschattungMinimaleElevationUeberHorizont.Text = CStr(p_VerschattungMinimaleElevationUeberHorizont_grad)
-        Me.numVerschattungMinimaleElevationUeberDach.Text = CStr(p_VerschattungMinimaleElevationUeberDach_grad)
+        Me.tbMinimalerSonnenwinkelUeberHorizont_grad.Text = CStr(p_VerschattungMinimaleElevationUeberHorizont_grad)
+        Me.tbMinimalerSonnenwinkelUeberGebaeude_grad.Text = CStr(p_VerschattungMinimaleElevationUeberDach_grad)
 
-        Me.numSchrittweiteMinuten.Text = CStr(p_VerschattungSchrittweiteInMinuten)
+        Me.tbBerechnungsintervall_minuten.Text = CStr(p_VerschattungSchrittweiteInMinuten)
 
-        Me.cp_SchattenfarbeSonnenSehrHoch.SelectedColor = p_VerschattungSchattenfarbeSonnenstandSehrHoch
-        Me.cp_SchattenfarbeSonnenHoch.SelectedColor = p_VerschattungSchattenfarbeSonnenstandHoch
-        Me.cp_SchattenfarbeSonnenNormal.SelectedColor = p_VerschattungSchattenfarbeSonnenstandNormal
-        Me.cp_SchattenfarbeSonnenNiedrig.SelectedColor = p_VerschattungSchattenfarbeSonnenstandNiedrig
-        Me.cp_SchattenfarbeSonnenSehrNiedrig.SelectedColor = p_VerschattungSchattenfarbeSonnenstandSehrNiedrig
+        Me.panFarbe1.BackColor = p_VerschattungSchattenfarbeSonnenstandSehrHoch
+        Me.panFarbe2.BackColor = p_VerschattungSchattenfarbeSonnenstandHoch
+        Me.panFarbe3.BackColor = p_VerschattungSchattenfarbeSonnenstandNormal
+        Me.panFarbe4.BackColor = p_VerschattungSchattenfarbeSonnenstandNiedrig
+        Me.panFarbe5.BackColor = p_VerschattungSchattenfarbeSonnenstandSehrNiedrig
     End Sub
 
     ''' <summary>
@@ -171,91 +171,91 @@ Partial Public Class FrmProgrammSetting
         ' ##### Ab hier: 3. Allgemeine Auslegungsparameter für PV ######
         ' #################################################################
 
-        Me.cbMaximalePhasenSchieflastBeachten.Checked = p_MaximalePhasenSchieflastBeachten
-        Me.cbManuellMaximalePhasenSchieflast.Checked = p_MaximalePhasenSchieflastManuell
+        Me.cbMaxPhasenSchieflastBeachten.Checked = p_MaximalePhasenSchieflastBeachten
+        Me.cbBenutzeUserMaxSchieflast.Checked = p_MaximalePhasenSchieflastManuell
         ' The numeric fields of this page are filled regardless of their checkbox state. This
         ' method changes no Enabled flags for them.
-        Me.numManuellMaximalePhasenSchieflast.Text = CStr(p_MaximalePhasenSchieflastManuellWert)
+        Me.tbMaxSchieflast.Text = CStr(p_MaximalePhasenSchieflastManuellWert)
 
-        Me.cbNutzeBenutzerdefiniertesAuslegungsverhaeltnis.Checked = p_BenutzeUserAuslegungsveraheltnis
-        Me.numMinimalesAuslegungsverhaeltnis.Text = CStr(p_MinimalesAuslegungsverhaeltnis)
-        Me.numMaximalesAuslegungsverhaeltnis.Text = CStr(p_MaximalesAuslegungsverhaeltnis)
+        Me.cbBenutzeUserAuslegungsverhaeltnis.Checked = p_BenutzeUserAuslegungsveraheltnis
+        Me.tbAuslegungsverhaeltnisVon_Prozent.Text = CStr(p_MinimalesAuslegungsverhaeltnis)
+        Me.tbAuslegungsverhaeltnisBis_Prozent.Text = CStr(p_MaximalesAuslegungsverhaeltnis)
 
-        Me.cbNutzeBenutzerdefinierteModultemperatur.Checked = p_BenutzeUserModulTemperatur
-        Me.numMinimaleModultemperaturUoc.Text = CStr(p_MinimaleModulTemperaturUoc)
-        Me.numMinimaleModultemperaturUmpp.Text = CStr(p_MinimaleModulTemperaturUmpp)
-        Me.numMaximaleModultemperatur.Text = CStr(p_MaximaleModulTemperatur)
+        Me.cbBenutzeUserModulTemperatur.Checked = p_BenutzeUserModulTemperatur
+        Me.tbTemperaturVonUoc_Grad.Text = CStr(p_MinimaleModulTemperaturUoc)
+        Me.tbTemperaturVonUmpp_Grad.Text = CStr(p_MinimaleModulTemperaturUmpp)
+        Me.tbTemperaturBis_Grad.Text = CStr(p_MaximaleModulTemperatur)
 
-        Me.lbxAuswahlFilterWR.Items.Clear()
+        Me.cmbFilterWaehlenWR.Items.Clear()
         ' The list box is only enabled when a filter list exists and has at least one name.
         ' Otherwise it stays empty and disabled.
         If p_ListeFilterWechselrichter IsNot Nothing AndAlso p_ListeFilterWechselrichter.getNamen.Count > 0 Then
             For Each w_Name As String In p_ListeFilterWechselrichter.getNamen
-                Me.lbxAuswahlFilterWR.Items.Add(w_Name)
+                Me.cmbFilterWaehlenWR.Items.Add(w_Name)
             Next
-            Me.lbxAuswahlFilterWR.Enabled = True
+            Me.cmbFilterWaehlenWR.Enabled = True
 
-            If Me.lbxAuswahlFilterWR.Items.Count > 0 Then
+            If Me.cmbFilterWaehlenWR.Items.Count > 0 Then
                 If p_FilterWechselrichterName <> String.Empty Then
                     ' In VB a Nothing string equals String.Empty, so a missing name also falls
                     ' through to index 0. A name not contained in the freshly filled list leaves
                     ' the box without a selection.
-                    Me.lbxAuswahlFilterWR.SelectedItem = p_FilterWechselrichterName
-                ElseIf Me.lbxAuswahlFilterWR.Items.Count > 0 Then
-                    Me.lbxAuswahlFilterWR.SelectedIndex = 0
+                    Me.cmbFilterWaehlenWR.SelectedItem = p_FilterWechselrichterName
+                ElseIf Me.cmbFilterWaehlenWR.Items.Count > 0 Then
+                    Me.cmbFilterWaehlenWR.SelectedIndex = 0
                 End If
             End If
         Else
-            Me.lbxAuswahlFilterWR.Enabled = False
+            Me.cmbFilterWaehlenWR.Enabled = False
         End If
 
         ' This is reached with no selection only when the stored name is not in the list or there
         ' is no list, because an empty name already selected index 0. The default flag is then
         ' cleared rather than left pointing at nothing, and the first entry is preselected if one
         ' exists.
-        If p_DefaultFilterVerwendenWR AndAlso Me.lbxAuswahlFilterWR.SelectedItem Is Nothing Then
-            Me.cbDefaultFilterVerwendenWR.Checked = False
-            If Me.lbxAuswahlFilterWR.Items.Count > 0 Then
-                Me.lbxAuswahlFilterWR.SelectedIndex = 0
+        If p_DefaultFilterVerwendenWR AndAlso Me.cmbFilterWaehlenWR.SelectedItem Is Nothing Then
+            Me.cbArtdesFiltersWR.Checked = False
+            If Me.cmbFilterWaehlenWR.Items.Count > 0 Then
+                Me.cmbFilterWaehlenWR.SelectedIndex = 0
             End If
         Else
-            Me.cbDefaultFilterVerwendenWR.Checked = p_DefaultFilterVerwendenWR
+            Me.cbArtdesFiltersWR.Checked = p_DefaultFilterVerwendenWR
         End If
 
-        Me.lbxAuswahlFilterPVModule.Items.Clear()
+        Me.cmbFilterWaehlenPV.Items.Clear()
         If p_ListeFilterPVModul IsNot Nothing AndAlso p_ListeFilterPVModul.getNamen.Count > 0 Then
             For Each w_Name As String In p_ListeFilterPVModul.getNamen
-                Me.lbxAuswahlFilterPVModule.Items.Add(w_Name)
+                Me.cmbFilterWaehlenPV.Items.Add(w_Name)
             Next
-            Me.lbxAuswahlFilterPVModule.Enabled = True
+            Me.cmbFilterWaehlenPV.Enabled = True
 
-            If Me.lbxAuswahlFilterPVModule.Items.Count > 0 Then
+            If Me.cmbFilterWaehlenPV.Items.Count > 0 Then
                 If p_FilterPVModuleName <> String.Empty Then
-                    Me.lbxAuswahlFilterPVModule.SelectedItem = p_FilterPVModuleName
-                ElseIf Me.lbxAuswahlFilterPVModule.Items.Count > 0 Then
-                    Me.lbxAuswahlFilterPVModule.SelectedIndex = 0
+                    Me.cmbFilterWaehlenPV.SelectedItem = p_FilterPVModuleName
+                ElseIf Me.cmbFilterWaehlenPV.Items.Count > 0 Then
+                    Me.cmbFilterWaehlenPV.SelectedIndex = 0
                 End If
             End If
         Else
-            Me.lbxAuswahlFilterPVModule.Enabled = False
+            Me.cmbFilterWaehlenPV.Enabled = False
         End If
 
         ' Same rule as for the inverter filter: the default flag is only kept when a module filter
         ' is actually selected.
-        If p_DefaultFilterVerwendenPV AndAlso Me.lbxAuswahlFilterPVModule.SelectedItem Is Nothing Then
-            Me.cbDefaultFilterVerwendenPV.Checked = False
-            If Me.lbxAuswahlFilterPVModule.Items.Count > 0 Then
-                Me.lbxAuswahlFilterPVModule.SelectedIndex = 0
+        If p_DefaultFilterVerwendenPV AndAlso Me.cmbFilterWaehlenPV.SelectedItem Is Nothing Then
+            Me.cbArtdesFiltersPV.Checked = False
+            If Me.cmbFilterWaehlenPV.Items.Count > 0 Then
+                Me.cmbFilterWaehlenPV.SelectedIndex = 0
             End If
         Else
-            Me.cbDefaultFilterVerwendenPV.Checked = p_DefaultFilterVerwendenPV
+            Me.cbArtdesFiltersPV.Checked = p_DefaultFilterVerwendenPV
         End If
 
         Me.cbAuslegungsalternativenErtrag.Checked = p_AuslegungsalternativenErtragZeigen
 
-        Me.numMaximalerSpannungsabfall.Text = CStr(p_MaximalerSpannungsabfall)
+        Me.tbSpannungsabfall_Maximal.Text = CStr(p_MaximalerSpannungsabfall)
 
-        Me.cbModulvarianzBenutzen.Checked = p_ModulvarianzAktiv
+        Me.cbModulvarianzVerwenden.Checked = p_ModulvarianzAktiv
 
     End Sub
 

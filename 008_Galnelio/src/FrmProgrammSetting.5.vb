@@ -10,7 +10,7 @@ Partial Public Class FrmProgrammSetting
         ' Rebuilds the ID from the current place and supplier selections, not from kompletteID. It
         ' needs the delegate to be set and cobOrt to hold a selected ComboBoxItemListe, or the
         ' call throws.
-        m_StandortKompletteID = m_ermitteleStandortKompletteID(CType(Me.userStandortAuswahl1.cobOrt.SelectedItem, Galnelio.Controls.ComboBoxItemListe).ID, CType(Me.userStandortAuswahl1.cobLieferant.SelectedItem, Galnelio.Standort.Typ.Lieferant))
+        m_StandortKompletteID = m_ermitteleStandortKompletteID(CType(Me.userStandortAuswahl.comboOrt.SelectedItem, Galnelio.Controls.ComboBoxItemListe).ID, CType(Me.userStandortAuswahl.comboLieferant.SelectedItem, Galnelio.Standort.Typ.Lieferant))
     End Sub
 
 
@@ -68,29 +68,29 @@ Partial Public Class FrmProgrammSetting
     Private Sub cbDachzeichnungWartungGangYAktiv_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The distance and count inputs can only be edited while this maintenance aisle is active.
         If cbDachzeichnungWartungGangYAktiv.Checked Then
-            txtDachzeichnungWartungGangYMaxAbstand.Enabled = True
-            cbDachzeichnungWartungGangYAnzahlPro.Enabled = True
+            tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Enabled = True
+            tbDachzeichnungWartungsgangBreiteY_m.Enabled = True
         Else
-            txtDachzeichnungWartungGangYMaxAbstand.Enabled = False
-            cbDachzeichnungWartungGangYAnzahlPro.Enabled = False
+            tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Enabled = False
+            tbDachzeichnungWartungsgangBreiteY_m.Enabled = False
         End If
 
     End Sub
 
     Private Sub cbDachzeichnungWartungGangXAktiv_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If cbDachzeichnungWartungGangXAktiv.Checked Then
-            txtDachzeichnungWartungGangXMaxAbstand.Enabled = True
-            cbDachzeichnungWartungGangXAnzahlPro.Enabled = True
+            tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Enabled = True
+            tbDachzeichnungWartungsgangBreiteX_m.Enabled = True
         Else
-            txtDachzeichnungWartungGangXMaxAbstand.Enabled = False
+            tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Enabled = False
 
-            cbDachzeichnungWartungGangXAnzahlPro.Enabled = False
+            tbDachzeichnungWartungsgangBreiteX_m.Enabled = False
         End If
     End Sub
 
     Private Sub buPfadauswahlzuProjektdateien_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myFolderDialog As New FolderBrowserDialog()
-        myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.StandartVerzeichnisDatenbanken
+        myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.PfadProjektdateien
         ' The dialog result is ignored. On Cancel, SelectedPath keeps its preset value, so the
         ' text box receives the stored default folder.
         myFolderDialog.ShowDialog()
@@ -98,7 +98,7 @@ Partial Public Class FrmProgrammSetting
             ' Guards against an unset default folder with no selection, which would otherwise
             ' blank the text box.
             If Not String.IsNullOrEmpty(myFolderDialog.SelectedPath) Then
-                PfadZuDateien.Text = myFolderDialog.SelectedPath
+                tbPfadProjektdateien.Text = myFolderDialog.SelectedPath
             End If
         Catch ex As Exception
         End Try
@@ -112,12 +112,12 @@ Partial Public Class FrmProgrammSetting
     ''' <remarks></remarks>
     Private Sub buPfadauswahlzuStuecklistenexporten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myFolderDialog As New FolderBrowserDialog()
-        myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.StandartVerzeichnisStuecklisten
+        myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.PfadStuecklistenexport
         ' As above, Cancel writes the preset export folder into the text box.
         myFolderDialog.ShowDialog()
         Try
             If Not String.IsNullOrEmpty(myFolderDialog.SelectedPath) Then
-                txtPfadzuStuecklisteexporten.Text = myFolderDialog.SelectedPath
+                tbPfadStuecklistenexport.Text = myFolderDialog.SelectedPath
             End If
         Catch ex As Exception
         End Try
@@ -240,8 +240,8 @@ Partial Public Class FrmProgrammSetting
     Private Sub cbBenutzeUserAuslegungsverhaeltnis_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The label and the input follow the checkbox, so the user ratio can only be entered while
         ' it is in use.
-        Me.lbAuslegungsverhaeltnisWr.Enabled = Me.cbBenutzeUserAuslegungsverhaeltnis.Checked
-        Me.nudAuslegungsverhaeltnisWr.Enabled = Me.cbBenutzeUserAuslegungsverhaeltnis.Checked
+        Me.tbAuslegungsverhaeltnisVon_Prozent.Enabled = Me.cbBenutzeUserAuslegungsverhaeltnis.Checked
+        Me.tbAuslegungsverhaeltnisBis_Prozent.Enabled = Me.cbBenutzeUserAuslegungsverhaeltnis.Checked
 
     End Sub
 End Class

@@ -7,9 +7,9 @@ Partial Public Class FrmProgrammSetting
     ''' Benutzereinstellungen für Modultemperatur in Auslegung verwenden
     ''' </summary>
     Private Sub cbBenutzeUserModulTemperatur_CheckedChanged(sender As Object, e As EventArgs)
-        nudMIT.Enabled = cbBenutzeUserModulTemperatur.Checked
-        nudMITMin.Enabled = cbBenutzeUserModulTemperatur.Checked
-        nudMITMax.Enabled = cbBenutzeUserModulTemperatur.Checked
+        tbTemperaturVonUmpp_Grad.Enabled = cbBenutzeUserModulTemperatur.Checked
+        tbTemperaturVonUoc_Grad.Enabled = cbBenutzeUserModulTemperatur.Checked
+        tbTemperaturBis_Grad.Enabled = cbBenutzeUserModulTemperatur.Checked
     End Sub
 
     ''' <summary>
@@ -20,13 +20,13 @@ Partial Public Class FrmProgrammSetting
     ''' </para>
     ''' </summary>
     Private Sub cbBenutzeUserMaxSchieflast_CheckedChanged(sender As Object, e As EventArgs)
-        nudUserMaxSchieflast.Enabled = cbBenutzeUserMaxSchieflast.Checked
-        cbBenutzeMaxSchieflast.Enabled = Not cbBenutzeUserMaxSchieflast.Checked
+        tbMaxSchieflast.Enabled = cbBenutzeUserMaxSchieflast.Checked
+        cbMaxPhasenSchieflastBeachten.Enabled = Not cbBenutzeUserMaxSchieflast.Checked
 
         ' The user value and the maximum option are mutually exclusive. Unticking the user value
         ' re-enables the maximum option but does not tick it again.
         If cbBenutzeUserMaxSchieflast.Checked Then
-            cbBenutzeMaxSchieflast.Checked = False
+            cbMaxPhasenSchieflastBeachten.Checked = False
         End If
     End Sub
 
@@ -112,38 +112,38 @@ Partial Public Class FrmProgrammSetting
     Private Sub buBenTexSchraegDurchsuchen_Click(sender As System.Object, e As System.EventArgs)
         Dim izVerwenden As Boolean
 
-        izVerwenden = TexturSuchen(picBenGrafikDachdeckung, m_bmpTexSchraegdach)
+        izVerwenden = TexturSuchen(picTexturBenutzerSchraegdach, m_bmpTexSchraegdach)
 
         ' The checkbox is ticked only after a texture really loaded. A cancelled or failed search
         ' leaves it as it was.
         If izVerwenden Then
-            If Not cbBenTexSchraegdach.Checked Then
-                cbBenTexSchraegdach.Checked = True
+            If Not chkTexturVerwendenSchraegdach.Checked Then
+                chkTexturVerwendenSchraegdach.Checked = True
             End If
         End If
     End Sub
 
     Private Sub buBenTexSchraegDelete_Click(sender As System.Object, e As System.EventArgs)
-        TexturLoeschen(picBenGrafikDachdeckung, picBenGrafikDachdeckungStandard)
+        TexturLoeschen(picTexturBenutzerSchraegdach, picSchraegdach)
         ' The standard picture gets its resource image back after the custom texture is removed.
-        picBenGrafikDachdeckungStandard.Image = My.Resources.ArtikelSchraegdachtexturhintergrund
+        picSchraegdach.Image = My.Resources.TexturSchraegdach
     End Sub
 
     Private Sub buBenTexFlachdachDurchsuchen_Click(sender As System.Object, e As System.EventArgs)
         Dim izVerwenden As Boolean
 
-        izVerwenden = TexturSuchen(picBenGrafikFlachdach, m_bmpTexFlachdach)
+        izVerwenden = TexturSuchen(picTexturBenutzerFlachdach, m_bmpTexFlachdach)
 
         If izVerwenden Then
-            If Not cbBenTexFlachdach.Checked Then
-                cbBenTexFlachdach.Checked = True
+            If Not chkTexturVerwendenFlachdach.Checked Then
+                chkTexturVerwendenFlachdach.Checked = True
             End If
         End If
     End Sub
 
     Private Sub buBenTexflachdachDelete_Click(sender As System.Object, e As System.EventArgs)
-        TexturLoeschen(picBenGrafikFlachdach, picBenGrafikFlachdachStandard)
-        picBenGrafikFlachdachStandard.Image = My.Resources.ArtikelFlachdachtexturhintergrund
+        TexturLoeschen(picTexturBenutzerFlachdach, picFlachdach)
+        picFlachdach.Image = My.Resources.TexturFlachdach
     End Sub
 
     ''' <summary>
@@ -262,16 +262,16 @@ Partial Public Class FrmProgrammSetting
     ''' Kundenartikelnummer verwenden
     ''' </summary>
     Private Sub cbKundenArtikelnummern_CheckedChanged(sender As Object, e As EventArgs)
-        txtKundenArtikelnummer.Enabled = cbKundenArtikelnummern.Checked
+        comboKundenArtikelnummern.Enabled = cbKundenArtikelnummern.Checked
     End Sub
 
     Private Sub hideFlachdachTextur()
-        labBenTexFlachdach.Visible = False
-        buBenTexFlachdachDurchsuchen.Visible = False
-        cbBenTexFlachdach.Visible = False
-        buBenTexflachdachDelete.Visible = False
-        picBenGrafikFlachdachStandard.Visible = False
-        picBenGrafikFlachdach.Visible = False
+        labDarstellungFlachdachTitel.Visible = False
+        buBenTexFlachDurchsuchen.Visible = False
+        chkTexturVerwendenFlachdach.Visible = False
+        buBenTexFlachDelete.Visible = False
+        picFlachdach.Visible = False
+        picTexturBenutzerFlachdach.Visible = False
     End Sub
 
 End Class

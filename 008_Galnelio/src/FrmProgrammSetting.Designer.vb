@@ -1,5 +1,5 @@
 Partial Class FrmProgrammSetting
-    Inherits Galnelio.Forms.FrmBase
+    Inherits FrmBase
 
     Friend WithEvents userStandortAuswahl As Galnelio.Controls.UserStandortAuswahl
     Friend WithEvents pStandort As Galnelio.Controls.Panel
