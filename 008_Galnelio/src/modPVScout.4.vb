@@ -119,7 +119,7 @@ Partial Public Module ModPVscout
             End If
 
             aktSpeicher.Vollzyklen = ToDouble(lineParts(9), 0.0)
-            aktSpeicher.Lebensdauer = ToDouble(lineParts(10), 0.0)
+            aktSpeicher.Lebensdauer = CInt(ToDouble(lineParts(10), 0.0))
             aktSpeicher.Nennspannung = ToDouble(lineParts(11), 0.0)
             aktSpeicher.MaxEntladeleistung = ToDouble(lineParts(12), 0.0)
             aktSpeicher.Batterietechnologie = lineParts(13)
