@@ -70,6 +70,103 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Länge in mm.</summary>
+        Public Property Modullaenge_mm As Decimal
+            Get
+                Return Laenge_mm
+            End Get
+            Set(value As Decimal)
+                Laenge_mm = value
+            End Set
+        End Property
+
+        Public Property LaengeInMM As Decimal
+            Get
+                Return Laenge_mm
+            End Get
+            Set(value As Decimal)
+                Laenge_mm = value
+            End Set
+        End Property
+
+        ''' <summary>Breite in mm.</summary>
+        Public Property Modulbreite_mm As Decimal
+            Get
+                Return Breite_mm
+            End Get
+            Set(value As Decimal)
+                Breite_mm = value
+            End Set
+        End Property
+
+        Public Property BreiteInMM As Decimal
+            Get
+                Return Breite_mm
+            End Get
+            Set(value As Decimal)
+                Breite_mm = value
+            End Set
+        End Property
+
+        ''' <summary>Zellenmaterial (das Modulmaterial).</summary>
+        Public Property Zellenmaterial As Galnelio.Typ.Zellenmaterial
+            Get
+                Return Modulmaterial
+            End Get
+            Set(value As Galnelio.Typ.Zellenmaterial)
+                Modulmaterial = value
+            End Set
+        End Property
+
+        ''' <summary>Nennleistung im MPP in W.</summary>
+        Public Property Pmpp As Decimal
+            Get
+                Return Pmpp_W
+            End Get
+            Set(value As Decimal)
+                Pmpp_W = value
+            End Set
+        End Property
+
+        Public Property NennleistungWp As Decimal
+            Get
+                Return Pmpp_W
+            End Get
+            Set(value As Decimal)
+                Pmpp_W = value
+            End Set
+        End Property
+
+        ''' <summary>MPP-Spannung bei STC in V.</summary>
+        Public Property vMpp As Decimal
+            Get
+                Return Umpp_V
+            End Get
+            Set(value As Decimal)
+                Umpp_V = value
+            End Set
+        End Property
+
+        ''' <summary>MPP-Strom bei STC in A.</summary>
+        Public Property ImppSTC As Decimal
+            Get
+                Return Impp_A
+            End Get
+            Set(value As Decimal)
+                Impp_A = value
+            End Set
+        End Property
+
+        ''' <summary>Kurzschlussstrom bei STC in A.</summary>
+        Public Property IkurzSTC As Decimal
+            Get
+                Return Isc_A
+            End Get
+            Set(value As Decimal)
+                Isc_A = value
+            End Set
+        End Property
+
         ''' <summary>Typenbezeichnung des Herstellers.</summary>
         Public Property Typ As String Implements Galnelio.Interface.Elektrik.IPVModul.Typ
             Get

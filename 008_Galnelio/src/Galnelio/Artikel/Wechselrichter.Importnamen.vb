@@ -507,6 +507,13 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
+        ''' <summary>AC-Nennleistung in kW.</summary>
+        Public ReadOnly Property PACAusgang_kW As Decimal
+            Get
+                Return PacNenn_VA / 1000D
+            End Get
+        End Property
+
         ''' <summary>Der Text der ersten Beschreibung.</summary>
         Public ReadOnly Property Beschreibung As String
             Get
