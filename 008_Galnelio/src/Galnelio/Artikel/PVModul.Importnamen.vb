@@ -167,6 +167,13 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Name des Moduls (der Text der ersten Beschreibung).</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return getBeschreibung1()
+            End Get
+        End Property
+
         ''' <summary>Typenbezeichnung des Herstellers.</summary>
         Public Property Typ As String Implements Galnelio.Interface.Elektrik.IPVModul.Typ
             Get

@@ -248,6 +248,16 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Bezeichnung des Speichers (sein Name).</summary>
+        Public Property Bezeichnung As String
+            Get
+                Return Name
+            End Get
+            Set(value As String)
+                Name = value
+            End Set
+        End Property
+
         Public Function getName() As String
             Return Name
         End Function
