@@ -6,7 +6,7 @@ using Galnelio.Wirtschaftlichkeit.Helper;
 
 namespace Galnelio.Wirtschaftlichkeit.Konverter
 {
-  public class Kredit
+  public partial class Kredit
   {
     private decimal m_Auszahlungsbetrag;
     private Kreditkondition m_KreditKonditionen;
