@@ -167,7 +167,7 @@ Partial Public Module ModPVscout
       If g_projekt.Projektdaten IsNot Nothing Then
         ' The date is read before the project data is updated, so the caller gets the value from
         ' before the update.
-        r_Aenderungsdatum = g_projekt.Projektdaten.Aenderungsdatum
+        r_Aenderungsdatum = g_projekt.Projektdaten.DatumAenderung
         'Projektdaten aktualisieren
         g_projekt.Projektdaten_Aktualisieren()
       Else

@@ -399,12 +399,12 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         ' this statement tells the serializer which class it should use
         ' to write the load profile data
-        If Me.LastprofildatenKorrespondierend IsNot Nothing Then
+        If Me.LastprofilImported IsNot Nothing Then
             ' XmlSerializer writes its own root element, named after the type unless the type sets
             ' a root name. There is no wrapper element here as in the other sections, so renaming
             ' the class changes what a reader has to look for.
             serializer = New XmlSerializer(GetType(Berechnung.Elektrik.Lastprofil.Lastprofil_Data))
-            serializer.Serialize(writer, Me.LastprofildatenKorrespondierend)
+            serializer.Serialize(writer, Me.LastprofilImported)
         End If
 
         ''''''''''

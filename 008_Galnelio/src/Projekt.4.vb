@@ -76,10 +76,10 @@ Partial Public Class Projekt
         ' the running application.
         m_ProductVersion = New Version("1.0.0.0")
         m_ProductName = Application.ProductName
-        ' Every new project starts with exactly one roof drawing with a fresh ID.
+        ' Every new project starts with exactly one roof drawing with the ID 1, as the default roof elsewhere.
         Dim ADachzeichnung As New DatenDachzeichnung
         ADachzeichnung.Bezeichnung = "Dach"
-        ADachzeichnung.ID = Guid.NewGuid
+        ADachzeichnung.ID = 1
         Daecher.Add(ADachzeichnung)
         ' The drawing is added first and then emptied, so the new project has a roof drawing with
         ' no roof areas.
