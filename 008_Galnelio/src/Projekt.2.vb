@@ -297,9 +297,9 @@ Partial Public Class Projekt
                             ' The bill of materials is reused if it already exists, not replaced
                             ' as in the reset cases. Whatever readXML does with existing content
                             ' applies.
-                            If BillofMaterials Is Nothing Then BillofMaterials = New Galnelio.Stueckliste.BillOfMaterialsListe
+                            If StueckListe Is Nothing Then StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
 
-                            BillofMaterials.readXML(p_reader)
+                            StueckListe.ReadXml(p_reader)
 
                         Case "SpeicherStueckliste"
                             If BillofMaterialsSpeicher Is Nothing Then BillofMaterialsSpeicher = New Galnelio.Stueckliste.BillOfMaterialsListe

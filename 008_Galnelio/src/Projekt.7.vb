@@ -40,11 +40,11 @@ Partial Public Class Projekt
             'Neue Stückliste erzeugen und von den "einfachen Monatges" und/oder Obrotor Sachen erzeugen
             m_stueckListenListe = New BillOfMaterialsListe
             'Erstmal immer die von den Modul berechnen. Danach können noch welche hinzugefügt werden.
-            m_stueckListenListe.Add((New PVscoutBerechneStueckliste).calcBillOfMaterialsModul(DaecherListe, p_DachID, p_FeldID))
+            m_stueckListenListe.addStueckliste((New PVscoutBerechneStueckliste).calcBillOfMaterialsModul(DaecherListe, p_DachID, p_FeldID))
 
             'Wenn eine Kombination da ist, dann die Stückliste dieser Konfiguration hinzufügen.
             If Kombination IsNot Nothing AndAlso Kombination.getKombinationen() IsNot Nothing AndAlso Kombination.getKombinationen().Count > 0 Then
-                m_stueckListenListe.Add(calcKompisAuslegung(Kombination, p_DachID, p_FeldID, 0, isResungKrueppel(p_DachID)))
+                m_stueckListenListe.addStueckliste(calcKompisAuslegung(Kombination, p_DachID, p_FeldID, 0, isResungKrueppel(p_DachID)))
             End If
 
             'ac plan bom adden
@@ -63,7 +63,7 @@ Partial Public Class Projekt
                 If zaehlerArtikel IsNot Nothing Then
                     acPlanBOM.Add(New BillOfMaterialsItem(-1, 1, 1, zaehlerArtikel, -1))
                 End If
-                m_stueckListenListe.Add(acPlanBOM)
+                m_stueckListenListe.addStueckliste(acPlanBOM)
             End If
 
             ' The Velterex mounting items are merged one by one into the existing list entry for
@@ -74,7 +74,7 @@ Partial Public Class Projekt
                     m_stueckListenListe.setBillOfMaterials(p_DachID, p_FeldID, aktBOM)
                 Next
             Else
-                m_stueckListenListe.Add((New PVscoutBerechneStueckliste).calcBillOfMaterials(DaecherListe, p_DachID, p_FeldID))
+                m_stueckListenListe.addStueckliste((New PVscoutBerechneStueckliste).calcBillOfMaterials(DaecherListe, p_DachID, p_FeldID))
 
                 Dim p_dachIDs As Integer()
 
@@ -101,7 +101,7 @@ Partial Public Class Projekt
 
             'Auslegung für aktives Feld übernehmen
             If ACAnschlussPlan IsNot Nothing Then
-                m_stueckListenListe.Add(ACAnschlussPlan.calcBillOfMaterials(p_DachID, p_FeldID))
+                m_stueckListenListe.addStueckliste(ACAnschlussPlan.calcBillOfMaterials(p_DachID, p_FeldID))
             End If
 
         Catch ex As Exception

@@ -1,0 +1,13 @@
+Partial Public Class Projekt
+
+    ' 342538: Werte, die Equals fuer die Projektspeicherung vergleicht.
+    Private m_EinheitsTypAzimutAbstand As String
+    Private m_MindestError As String
+    Private m_MindestAbstandWarnung As String
+
+    ''' <summary>
+    ''' Die Stueckliste des Speichers, wie ReadXml sie aus dem Element "SpeicherStueckliste" liest.
+    ''' </summary>
+    Public Property BillofMaterialsSpeicher As Galnelio.Stueckliste.BillOfMaterialsListe
+
+End Class
