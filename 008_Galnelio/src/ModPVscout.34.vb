@@ -196,7 +196,7 @@ Partial Public Module ModPVscout
 
         ' p_StandortID and p_StandortName are ByVal here, so the rewrite done by changeStandortID
         ' stays local to this call.
-        streamEingabe = New StreamReader(getKlartextStream(KlarTextStandortePath, p_StandortID, p_StandortName))
+        streamEingabe = getKlartextStream(KlarTextStandortePath, p_StandortID, p_StandortName).Stream
 
         arrHäufigkeit = getEinstrahlungsHaufigkeiten(streamEingabe, p_Neigung_grad, p_Ausrichtung_grad)
 
@@ -279,21 +279,21 @@ Partial Public Module ModPVscout
         uebergabe.Rohdaten.Einstrahlungen = getValues(rohdaten.Einstrahlungen)
         uebergabe.Rohdaten.Temperaturen = getValues(rohdaten.Temperaturen)
 
-        uebergabe.Parameter = New Galnelio.WetSynService.ZeitschritteParameter
+        uebergabe.ZeitschritteParameter = New Galnelio.WetSynService.ZeitschritteParameter
         ' Fixed values: albedo 0.2, tilt and orientation 0, i.e. a horizontal surface.
-        uebergabe.Parameter.Albedo = 0.2
-        uebergabe.Parameter.Neigung = 0.0
-        uebergabe.Parameter.Zeitzone = rohdaten.Zeitzone
-        uebergabe.Parameter.Ausrichtung = 0.0
-        uebergabe.Parameter.Stuetzstellendichte = CInt(rohdaten.Stuetzstellendichte)
+        uebergabe.ZeitschritteParameter.Albedo = 0.2
+        uebergabe.ZeitschritteParameter.Neigung = 0.0
+        uebergabe.ZeitschritteParameter.Zeitzone = rohdaten.Zeitzone
+        uebergabe.ZeitschritteParameter.Ausrichtung = 0.0
+        uebergabe.ZeitschritteParameter.Stuetzstellendichte = CInt(rohdaten.Stuetzstellendichte)
         ' CInt rounds a fractional year to the nearest integer, with halves going to even.
-        uebergabe.Parameter.Startjahr = CStr(CInt(rohdaten.Jahr))
-        If uebergabe.Parameter.Startjahr Is Nothing Then
-            uebergabe.Parameter.Startjahr = CStr(1)
+        uebergabe.ZeitschritteParameter.Startjahr = CStr(CInt(rohdaten.Jahr))
+        If uebergabe.ZeitschritteParameter.Startjahr Is Nothing Then
+            uebergabe.ZeitschritteParameter.Startjahr = CStr(1)
         End If
-        uebergabe.Parameter.Hoehe = CDbl(rohdaten.Hoehe)
+        uebergabe.ZeitschritteParameter.Hoehe = CDbl(rohdaten.Hoehe)
         ' The synthesis covers a single year.
-        uebergabe.Parameter.AnzahlJahre = 1
+        uebergabe.ZeitschritteParameter.AnzahlJahre = 1
 
         Return uebergabe
     End Function
