@@ -297,9 +297,9 @@ Partial Public Class Projekt
                             ' The bill of materials is reused if it already exists, not replaced
                             ' as in the reset cases. Whatever readXML does with existing content
                             ' applies.
-                            If BillofMaterials Is Nothing Then BillofMaterials = New Galnelio.Stueckliste.BillOfMaterialsListe
+                            If StueckListe Is Nothing Then StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
 
-                            BillofMaterials.readXML(p_reader)
+                            StueckListe.ReadXml(p_reader)
 
                         Case "SpeicherStueckliste"
                             If BillofMaterialsSpeicher Is Nothing Then BillofMaterialsSpeicher = New Galnelio.Stueckliste.BillOfMaterialsListe
@@ -598,7 +598,7 @@ Partial Public Class Projekt
                         Case "Lastprofil_Datenjahr"
                             Me.m_Lastprofil_Datenjahr = CStr(p_reader.ReadElementString)
 
-                        Case "LastprofilImportedDefaultLastProfil", "LastProfil_Gewaehlt"
+                        Case "LastprofilImportedDefaultLastProfil", "LastProfil_Gewaehlt", "Lastprofil_Data"
                             Dim xm As New System.Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data))
                             Me.m_LastprofilImported = New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
 
