@@ -94,7 +94,7 @@ Partial Public Class FrmProgrammSetting
         ' The flat roof controls are only filled when FlachdachVerfuegbar() is true. Otherwise
         ' they keep their current state and p_TexturFlachdach is never read, so it may then be
         ' Nothing.
-        If FlachdachVerfuegbar() Then
+        If ModStyleVerwaltung.FlachdachAktiv() Then
             Me.chkTexturVerwendenFlachdach.Checked = p_TexturVerwendenFlachdach
             If Object.Equals(p_TexturFlachdach.Tag, My.Resources.TexturFlachdach.Tag) Then
                 Me.picFlachdach.Image = p_TexturFlachdach

@@ -40,7 +40,7 @@ Partial Public Class FrmProgrammSetting
         ' checkboxes keep their current visibility.
         If Not p_steucklisteSettings Is Nothing Then
             If Not p_steucklisteSettings.MaterialMaterialverbund Is Nothing Then
-                answer = Me.cobMaterialMaterialverbund.ItemListe.FindListItem(p_steucklisteSettings.MaterialMaterialverbund)
+                answer = Me.cobMaterialMaterialverbund.FindStringExact(p_steucklisteSettings.MaterialMaterialverbund)
             End If
             If answer = -1 Then
                 ' Needs at least one item, or setting index 0 throws.
@@ -188,7 +188,7 @@ Partial Public Class FrmProgrammSetting
                 If TypeOf ctrl Is Galnelio.Controls.IReloadable Then
                     If Not ctrl Is Nothing Then
 
-                        DirectCast(ctrl, Galnelio.Controls.IReloadable).reload()
+                        DirectCast(ctrl, Galnelio.Controls.IReloadable).ReloadMe()
                     End If
 
                     If ctrl.Controls.Count > 0 Then

@@ -218,6 +218,13 @@ Module ModStyleVerwaltung
         Return True
 
     End Function
+    ' Die Auslegungs-, Dachzeichnungs- und Stücklistenteile (Registerkarten der Programmeinstellungen).
+    Function BerechnungsoftwareAktiv() As Boolean
+
+        Return True
+
+    End Function
+
     Function FlachdachNeigungAktiv() As Boolean
 
         Return False

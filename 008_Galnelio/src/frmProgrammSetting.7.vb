@@ -79,8 +79,8 @@ Partial Class FrmProgrammSetting
         dlg = New FolderBrowserDialog
 
         ' The dialog opens at the current application path. If the user cancels, SelectedPath
-        ' keeps this preset value, so the box still receives g_SettingsApplication.Pfad.
-        dlg.SelectedPath = g_SettingsApplication.Pfad
+        ' keeps this preset value, so the box still receives g_SettingsApplication.PathToCentralDB.
+        dlg.SelectedPath = g_SettingsApplication.PathToCentralDB
 
         ' The dialog result is not checked. Accepting and cancelling both fall through to the same
         ' copy below.
