@@ -106,9 +106,9 @@ Namespace GUI.PVSpeicher
             Dim frmDiagramm As Frm.Diagram.FrmErtragsDiagram
             frmDiagramm = New Frm.Diagram.FrmErtragsDiagram(Me.FindForm, Galnelio.Controls.StatusMonitor.Message.TITLEDIAGRAMFORM.GT)
 
-            ' The image is sized from pbDiagramm before the dialog is shown. Each click builds a
+            ' The image is sized from pbDiagram before the dialog is shown. Each click builds a
             ' new modal form; none is kept.
-            frmDiagramm.pbDiagramm.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagramm.Width, frmDiagramm.pbDiagramm.Height)("")
+            frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)("")
             frmDiagramm.ShowDialog()
 
         End Sub
@@ -122,13 +122,13 @@ Namespace GUI.PVSpeicher
             If (lx Is Nothing) OrElse lx.IsDisposed Then
                 lx = New Frm.Diagram.FrmErtragsDiagram(Me.FindForm, Galnelio.Controls.StatusMonitor.Message.TITLEDIAGRAMFORM.CG)
                 ' The size is set before the image is built, because the image is drawn from
-                ' pbDiagramm's size.
+                ' pbDiagram's size.
                 lx.Width = 400
                 lx.Height = 600
-                lx.pbDiagramm.BackgroundImageLayout = ImageLayout.Center
+                lx.pbDiagram.BackgroundImageLayout = ImageLayout.Center
                 ' The chart is 20 pixels narrower than the picture box (for example 360 gives 340)
                 ' and is centred in it.
-                lx.pbDiagramm.BackgroundImage = ModPVscout.GetDiagrammEigenverbrauch(lx.pbDiagramm.Width - 20, lx.pbDiagramm.Height, m_KombinationMitAkkuList.getItem(m_index), False)
+                lx.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammEigenverbrauch(lx.pbDiagram.Width - 20, lx.pbDiagram.Height, m_KombinationMitAkkuList.getItem(m_index), False)
                 lx.Show()
             Else
                 lx.BringToFront()

@@ -33,6 +33,16 @@ Namespace Galnelio.Artikel
         ''' <summary>Ob der Artikel in der Datenbank aktiv ist; inaktive Einträge lassen die Suchen in den Datenbanken aus.</summary>
         Public Property Aktiv As Boolean = True
 
+        ''' <summary>Die Bezeichnung in den Sprachen (die erste Beschreibung), wie die Importe sie setzen.</summary>
+        Public Property ArtikelText As Galnelio.Datentypen.ArtikelText
+            Get
+                Return Beschreibung1
+            End Get
+            Set(value As Galnelio.Datentypen.ArtikelText)
+                Beschreibung1 = value
+            End Set
+        End Property
+
         Public Sub New()
             MyBase.New()
         End Sub
@@ -74,6 +84,47 @@ Namespace Galnelio.Artikel
             If Beschreibung1 Is Nothing Then Return String.Empty
             Return Beschreibung1.getArtikelText()
         End Function
+
+        ''' <summary>
+        ''' Der Text der zweiten Beschreibung in der aktuellen Sprache.
+        ''' </summary>
+        Public Overridable Function getBeschreibung2() As String
+            If Beschreibung2 Is Nothing Then Return String.Empty
+            Return Beschreibung2.getArtikelText()
+        End Function
+
+        ''' <summary>Ob der Artikel lieferbar ist.</summary>
+        Public Property Verfuegbar As Boolean
+            Get
+                Return ArtikelIstVerfuegbar
+            End Get
+            Set(value As Boolean)
+                ArtikelIstVerfuegbar = value
+            End Set
+        End Property
+
+        Public Function getArtikelnummer() As String
+            Return Artikelnummer
+        End Function
+
+        ''' <summary>Die Artikelnummer (unter den Namen der Exporte und Masken).</summary>
+        Public Property ArtNr As String
+            Get
+                Return Artikelnummer
+            End Get
+            Set(value As String)
+                Artikelnummer = value
+            End Set
+        End Property
+
+        Public Property ArtikelNr As String
+            Get
+                Return Artikelnummer
+            End Get
+            Set(value As String)
+                Artikelnummer = value
+            End Set
+        End Property
 
         Public Overrides Function ToString() As String
             Return getBeschreibung1()

@@ -58,6 +58,7 @@ Namespace Galnelio.Artikel
                 m_Pmpp_PosTol = p_PVModul.m_Pmpp_PosTol
                 m_ZellenInReihe = p_PVModul.m_ZellenInReihe
                 m_ModulRahmen = p_PVModul.m_ModulRahmen
+                kopiereImportwerte(p_PVModul)
             End If
         End Sub
 
@@ -83,7 +84,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Leerlaufspannung bei STC.</summary>
-        Public Property Uoc_V As Decimal
+        Public Property Uoc_V As Decimal Implements IPVModul.Uoc_V
             Get
                 Return m_Uoc_V
             End Get
@@ -93,7 +94,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Kurzschlussstrom bei STC.</summary>
-        Public Property Isc_A As Decimal
+        Public Property Isc_A As Decimal Implements IPVModul.Isc_A
             Get
                 Return m_Isc_A
             End Get
@@ -103,7 +104,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>MPP-Spannung bei STC.</summary>
-        Public Property Umpp_V As Decimal
+        Public Property Umpp_V As Decimal Implements IPVModul.Umpp_V
             Get
                 Return m_Umpp_V
             End Get
@@ -113,7 +114,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>MPP-Strom bei STC.</summary>
-        Public Property Impp_A As Decimal
+        Public Property Impp_A As Decimal Implements IPVModul.Impp_A
             Get
                 Return m_Impp_A
             End Get
@@ -296,7 +297,7 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public ReadOnly Property Nennleistung As Decimal
+        Public ReadOnly Property Nennleistung As Decimal Implements IPVModul.Nennleistung
             Get
                 Return Pmpp_W
             End Get
@@ -330,7 +331,7 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public ReadOnly Property Flaeche_qm As Decimal
+        Public ReadOnly Property Flaeche_qm As Decimal Implements IPVModul.Flaeche_qm
             Get
                 Return Flaeche_m2
             End Get
@@ -406,6 +407,7 @@ Namespace Galnelio.Artikel
                     m_ModulRahmen = New Galnelio.Typ.PVModulrahmen
                     m_ModulRahmen.ReadXml(p_reader)
                 Case Else
+                    If leseImportwert(p_reader) Then Return True
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
@@ -435,6 +437,7 @@ Namespace Galnelio.Artikel
                 m_ModulRahmen.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             End If
+            schreibeImportwerte(p_writer)
         End Sub
 #End Region
 

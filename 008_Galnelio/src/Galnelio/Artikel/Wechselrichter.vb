@@ -83,6 +83,7 @@ Namespace Galnelio.Artikel
                             End If
                         Next
                     End If
+                    kopiereImportwerte(p_Wechselrichter)
                 End With
             End If
         End Sub
@@ -157,7 +158,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>DC-Nennleistung.</summary>
-        Public Property PdcNenn_W As Decimal
+        Public Property PdcNenn_W As Decimal Implements IWechselrichter.PdcNenn_W
             Get
                 Return m_PdcNenn_W
             End Get
@@ -184,7 +185,7 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
-        Public Property EtaEuro_Absolute As Decimal
+        Public Property EtaEuro_Absolute As Decimal Implements IWechselrichter.EtaEuro_Absolute
             Get
                 Return m_EtaEuro_Absolute
             End Get
@@ -309,7 +310,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Artikelnummern der Speicher, die mit dem Wechselrichter kombiniert werden können.</summary>
-        Public Property KombinierbarePvSpeicher As List(Of String)
+        Public Property KombinierbarePvSpeicher As List(Of String) Implements IWechselrichter.KombinierbarePvSpeicher
             Get
                 Return m_KombinierbarePvSpeicher
             End Get
@@ -583,6 +584,7 @@ Namespace Galnelio.Artikel
                 Case "IdcMax_A" : r_tmpIdcMaxGesamtWR_A = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "PdcMax_W" : r_tmpPdcMaxGesamtWR_W = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case Else
+                    If leseImportwert(p_reader) Then Return True
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
@@ -624,6 +626,7 @@ Namespace Galnelio.Artikel
                 Next
             End If
             p_writer.WriteEndElement()
+            schreibeImportwerte(p_writer)
         End Sub
 #End Region
 
