@@ -135,7 +135,7 @@ Namespace Renvotro.Artikel
             End If
             ' Lengths within 0.01 mm count as equal, so 1000.004 and 1000.0 match, while 1000.02
             ' and 1000.0 do not.
-            If (Math.Abs(p_ObjA.SchienenLaenge_mm - p_ObjB.SchienenLaenge_mm) > 0.01) Then
+            If (System.Math.Abs(p_ObjA.SchienenLaenge_mm - p_ObjB.SchienenLaenge_mm) > 0.01) Then
                 Return False
             End If
             'auf neues Profiltyp checken

@@ -171,7 +171,7 @@ Partial Public Class Klemmsystem
                 ' Child elements may come in any order. Unknown ones are read and discarded, so
                 ' extra elements in the XML do no harm.
                 Do While Not (reader.LocalName = sXMLAlias And reader.NodeType = System.Xml.XmlNodeType.EndElement)
-                    If reader.NodeType = Xml.XmlNodeType.Element _
+                    If reader.NodeType = System.Xml.XmlNodeType.Element _
                     Then
                         sNodeName = reader.LocalName
 
@@ -230,7 +230,7 @@ Partial Public Class Klemmsystem
 
         writer.WriteElementString("TextKey", m_TextKey)
         writer.WriteElementString("ResourceStreamIcon", m_NameResourceStreamIcon)
-        writer.WriteElementString("mm", Xml.XmlConvert.ToString(m_SpaltZwischenDenModulen_mm))
+        writer.WriteElementString("mm", System.Xml.XmlConvert.ToString(m_SpaltZwischenDenModulen_mm))
 
         ' With no frame type, the element is left out. ReadXml then keeps the frame type the
         ' object already has, which is UNBEKANNT after the parameterless constructor.
