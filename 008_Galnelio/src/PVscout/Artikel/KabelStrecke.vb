@@ -180,6 +180,12 @@ Namespace PVscout.Artikel
             End Set
         End Property
 
+        Private ReadOnly Property IKabel_Nennquerschnitt_mm2() As Decimal Implements Galnelio.Interface.Elektrik.IKabel.Nennquerschnitt_mm2
+            Get
+                Return Nennquerschnitt_mm2
+            End Get
+        End Property
+
         Public Property EinfacheLaenge_m() As Double Implements Galnelio.Interface.Elektrik.IStrecke.EinfacheLaenge_m
             Get
                 Return m_EinfacheLaenge_m

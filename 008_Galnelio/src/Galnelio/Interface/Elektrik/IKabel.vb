@@ -7,6 +7,7 @@ Namespace Galnelio.Interface.Elektrik
         Property Anschluss As Galnelio.Typ.Anschluss
         Property Stecker As Galnelio.Typ.Stecker
         Property StreckenTyp As Galnelio.Typ.Strecke
+        ReadOnly Property Nennquerschnitt_mm2 As Decimal
     End Interface
 
 End Namespace
