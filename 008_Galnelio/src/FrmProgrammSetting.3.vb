@@ -56,7 +56,7 @@ Partial Public Class FrmProgrammSetting
         r_Settings.setGUIPreference(textGUIPreference.Text)
 
         'Datenbank
-        r_Settings.setDBModulePath(Me.textDBModulePath.Text)
+        r_Settings.setDBModulePath(Me.tbPfadDB.Text)
 
         r_Settings.SetDefaultTaschenPlatzierung(EinheitenKonverter.getDecimalWertZuUI(Me.textDefault_TaschenPlatzierung.Text))
 
@@ -84,11 +84,11 @@ Partial Public Class FrmProgrammSetting
 
         ' If the table was never filled or no culture is selected, the preferred culture in the
         ' settings stays as it was.
-        If m_hashNativeNameFromCIToShortcutCI IsNot Nothing AndAlso Me.cmbPreferredCultureInfo.SelectedItem IsNot Nothing Then
+        If m_hashNativeNameFromCIToShortcutCI IsNot Nothing AndAlso Me.comboCultureInfos.SelectedItem IsNot Nothing Then
 
             ' A Hashtable returns Nothing for a missing key, so a display name not in the table
             ' passes Nothing on as the culture.
-            Dim shortcutCI As CultureInfo = Me.m_hashNativeNameFromCIToShortcutCI(Me.cmbPreferredCultureInfo.SelectedItem)
+            Dim shortcutCI As CultureInfo = Me.m_hashNativeNameFromCIToShortcutCI(Me.comboCultureInfos.SelectedItem)
             r_Settings.setPreferredCultureInfo(shortcutCI)
 
         End If

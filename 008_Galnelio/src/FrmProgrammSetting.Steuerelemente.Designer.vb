@@ -451,4 +451,29 @@ Partial Class FrmProgrammSetting
         fillComboboxAndSelectKey(Me.cobMaterialMaterialverbund, String.Empty)
     End Sub
 
+    ''' <summary>
+    ''' Das in der Auswahl gewählte Einheitensystem.
+    ''' </summary>
+    Private ReadOnly Property einheitensystem As Galnelio.Typ.Einheitensystem
+        Get
+            Return CType(comboEinheitensysteme.SelectedItem, Galnelio.Typ.Einheitensystem)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Der Kunde mit eigenen Artikelnummern, wenn angehakt; sonst ein leerer (keine eigenen Artikelnummern).
+    ''' </summary>
+    Private ReadOnly Property LetzterKunde As Welvotia.Typ.FremdKunde
+        Get
+            If cbKundenArtikelnummern.Checked Then
+                For Each kunde As Welvotia.Typ.FremdKunde In ModDatenbankGarleRen.getDatabaseKundenMitEigenenArtikelNummernWelvotia()
+                    If kunde.NameKunde = CStr(comboKundenArtikelnummern.SelectedItem) Then
+                        Return kunde
+                    End If
+                Next
+            End If
+            Return New Welvotia.Typ.FremdKunde("", "", "")
+        End Get
+    End Property
+
 End Class
