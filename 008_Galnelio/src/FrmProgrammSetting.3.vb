@@ -121,15 +121,14 @@ Partial Public Class FrmProgrammSetting
 
         r_Settings.setEigenesLogo(EigenesLogo)
 
-        ' Frame width and length are passed unchanged. The gap and the four margins are taken as
-        ' millimetres and converted to internal units.
-        r_Settings.setWartungsGang(New Wartungsgang(Me.OriginalerWert_Modulrahmen_Breite,
-                           Me.OriginalerWert_Modulrahmen_Laenge,
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Gang_zwischen_modul, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_rechts_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_links_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_oberer_rand_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_unterer_rand_min, Einheiten.MM)))
+        ' The walkway of the roof drawing tab: active flags, widths and start distances, shown in
+        ' metres and held in millimetres (as writeValuesDachzeichnung shows them).
+        r_Settings.setWartungsGang(New Wartungsgang(Me.cbDachzeichnungWartungGangXAktiv.Checked,
+                           Me.cbDachzeichnungWartungGangYAktiv.Checked,
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangBreiteX_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangBreiteY_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Text)))
 
         ' Rechnung Vorschriften
         r_Settings.setLohnkosten(EinheitenKonverter.getDecimalWertZuUI(Me.textLohnkosten.Text))

@@ -476,4 +476,14 @@ Partial Class FrmProgrammSetting
         End Get
     End Property
 
+    ''' <summary>
+    ''' Ein in Metern angezeigter Wert in Millimetern; ein leeres Feld gilt als 0.
+    ''' </summary>
+    Private Function MeterInMillimeter(ByVal p_Text As String) As Decimal
+        If String.IsNullOrEmpty(p_Text) Then
+            Return 0D
+        End If
+        Return CDec(p_Text) * 1000D
+    End Function
+
 End Class
