@@ -56,7 +56,7 @@ Partial Public Class FrmProgrammSetting
         r_Settings.setGUIPreference(textGUIPreference.Text)
 
         'Datenbank
-        r_Settings.setDBModulePath(Me.textDBModulePath.Text)
+        r_Settings.setDBModulePath(Me.tbPfadDB.Text)
 
         r_Settings.SetDefaultTaschenPlatzierung(EinheitenKonverter.getDecimalWertZuUI(Me.textDefault_TaschenPlatzierung.Text))
 
@@ -84,11 +84,11 @@ Partial Public Class FrmProgrammSetting
 
         ' If the table was never filled or no culture is selected, the preferred culture in the
         ' settings stays as it was.
-        If m_hashNativeNameFromCIToShortcutCI IsNot Nothing AndAlso Me.cmbPreferredCultureInfo.SelectedItem IsNot Nothing Then
+        If m_hashNativeNameFromCIToShortcutCI IsNot Nothing AndAlso Me.comboCultureInfos.SelectedItem IsNot Nothing Then
 
             ' A Hashtable returns Nothing for a missing key, so a display name not in the table
             ' passes Nothing on as the culture.
-            Dim shortcutCI As CultureInfo = Me.m_hashNativeNameFromCIToShortcutCI(Me.cmbPreferredCultureInfo.SelectedItem)
+            Dim shortcutCI As CultureInfo = Me.m_hashNativeNameFromCIToShortcutCI(Me.comboCultureInfos.SelectedItem)
             r_Settings.setPreferredCultureInfo(shortcutCI)
 
         End If
@@ -121,15 +121,14 @@ Partial Public Class FrmProgrammSetting
 
         r_Settings.setEigenesLogo(EigenesLogo)
 
-        ' Frame width and length are passed unchanged. The gap and the four margins are taken as
-        ' millimetres and converted to internal units.
-        r_Settings.setWartungsGang(New Wartungsgang(Me.OriginalerWert_Modulrahmen_Breite,
-                           Me.OriginalerWert_Modulrahmen_Laenge,
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Gang_zwischen_modul, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_rechts_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_links_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_oberer_rand_min, Einheiten.MM),
-                           EinheitenKonverter.getDecimalWertZumIntern(Me.OriginalerWert_Aufmass_unterer_rand_min, Einheiten.MM)))
+        ' The walkway of the roof drawing tab: active flags, widths and start distances, shown in
+        ' metres and held in millimetres (as writeValuesDachzeichnung shows them).
+        r_Settings.setWartungsGang(New Wartungsgang(Me.cbDachzeichnungWartungGangXAktiv.Checked,
+                           Me.cbDachzeichnungWartungGangYAktiv.Checked,
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangBreiteX_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangBreiteY_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangXAbstandBeginnenNach_m.Text),
+                           MeterInMillimeter(Me.tbDachzeichnungWartungsgangYAbstandBeginnenNach_m.Text)))
 
         ' Rechnung Vorschriften
         r_Settings.setLohnkosten(EinheitenKonverter.getDecimalWertZuUI(Me.textLohnkosten.Text))
