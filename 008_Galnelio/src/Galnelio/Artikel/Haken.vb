@@ -180,11 +180,9 @@ Namespace Galnelio.Artikel
             Return objN
         End Function
 
-        Public ReadOnly Property toString() As String
-            Get
-                Return Me.getBeschreibung1
-            End Get
-        End Property
+        Public Overrides Function ToString() As String
+            Return Me.getBeschreibung1
+        End Function
 
         Public Overridable Shadows Function Clone() As Object
             Return Me.Copy
