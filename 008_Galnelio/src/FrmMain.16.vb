@@ -205,8 +205,8 @@ Partial Public Class FrmMain
             ' entries without a culture, are left unchanged.
             For Each item As Object In Me.MenuStripMain.Items
                 If TypeOf item Is MenuItemLanguageEntryItemsImage Then
-                    If DirectCast(item, MenuItemLanguageEntryItemsImage).Culture IsNot Nothing Then
-                        If DirectCast(item, MenuItemLanguageEntryItemsImage).Culture.Name = p_culture.Name Then
+                    If DirectCast(item, MenuItemLanguageEntryItemsImage).CultureInfo IsNot Nothing Then
+                        If DirectCast(item, MenuItemLanguageEntryItemsImage).CultureInfo.Name = p_culture.Name Then
                             DirectCast(item, MenuItemLanguageEntryItemsImage).Checked = True
                         Else
                             DirectCast(item, MenuItemLanguageEntryItemsImage).Checked = False

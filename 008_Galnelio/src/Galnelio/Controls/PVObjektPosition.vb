@@ -32,6 +32,17 @@ Partial Public Class PVObjektPosition
             Me.m_Modus = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' The look the main window's designer gives this tool; kept for the designer.
+    ''' </summary>
+    Public Property FlatStyle As System.Windows.Forms.FlatStyle
+
+    ''' <summary>
+    ''' The object whose position is edited. The designer sets Nothing; the updates work on the
+    ''' element selected in the roof drawing.
+    ''' </summary>
+    Public Property PVObjekt As Object
 #End Region
 
 

@@ -10,5 +10,10 @@ Public Class ToolStripStatusLabel
         MyBase.New
     End Sub
 
+    ''' <summary>
+    ''' Set by the main window's designer for the licence label; stored only.
+    ''' </summary>
+    Public Property Automode As Boolean
+
 End Class
 End Namespace

@@ -3,6 +3,19 @@ Public Class UserBanner
 
     Public Event StarteAktivierung()
 
+    ''' <summary>
+    ''' The banner picture (the theme banner the main window sets); drawn as the background, as
+    ''' the constructor does with the LANDANEX banner.
+    ''' </summary>
+    Public Property Image As System.Drawing.Image
+        Get
+            Return Me.BackgroundImage
+        End Get
+        Set(ByVal value As System.Drawing.Image)
+            Me.BackgroundImage = value
+        End Set
+    End Property
+
     Public Sub New()
 
         ' Dieser Aufruf ist für den Designer erforderlich.
