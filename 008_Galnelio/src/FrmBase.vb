@@ -48,6 +48,17 @@ Public Class FrmBase
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' A dialog of p_parent with p_title in its header: the parent owns it and it opens centred
+    ''' on the parent.
+    ''' </summary>
+    Sub New(ByVal p_parent As Form, ByVal p_title As String)
+        Me.New()
+        Me.Owner = p_parent
+        MyBase.StartPosition = FormStartPosition.CenterParent
+        Me.Title = p_title
+    End Sub
 #End Region
 
 #Region "Properties"
