@@ -36,6 +36,11 @@ Namespace Galnelio.Controls.Menue
             End Set
         End Property
 
+        ''' <summary>
+        ''' Set by the main window on the first entry of the language choice; stored only.
+        ''' </summary>
+        Public Property ShowExpand As Boolean
+
         <System.ComponentModel.Browsable(False)>
         Public Overrides Property Text As String
             Get
