@@ -21,13 +21,13 @@ Partial Public Module ModPVscout
     Public Function getGestellSonnenEinfallsWinkel_grad() As Integer
         ' Integer.MinValue marks "no angle": no project, no roof type, or roof inclination of zero
         ' or less. Callers must test for it before using the result.
-        If g_projekt Is Nothing OrElse dachart() Is Nothing OrElse dachart().getNeigungsgrad <= 0 Then Return Integer.MinValue
+        If g_projekt Is Nothing OrElse getDachart() Is Nothing OrElse getDachart().getNeigungsgrad <= 0 Then Return Integer.MinValue
         ' A mounting frame's inclination takes precedence over the roof's own inclination.
-        If dachart().getGestell IsNot Nothing Then Return dachart().getGestell.getNeigungsgrad
-        Return dachart().getNeigungsgrad
+        If getDachart().getGestell IsNot Nothing Then Return getDachart().getGestell.getNeigungsgrad
+        Return getDachart().getNeigungsgrad
     End Function
     Public Function getGestellDachart() As Galnelio.Typ.Dachart
-        If g_projekt IsNot Nothing AndAlso dachart() IsNot Nothing Then Return CType(dachart, Galnelio.Typ.Dachart)
+        If g_projekt IsNot Nothing AndAlso getDachart() IsNot Nothing Then Return CType(getDachart(), Galnelio.Typ.Dachart)
         ' Without a project or roof type the default is SATTELDACH.
         Return Galnelio.Typ.Dachart.SATTELDACH
     End Function
