@@ -1,5 +1,8 @@
-' Module members that the print and roof parts of ModPVscout (ModPVscout.58, ModPVscout.70) ask for.
+' Module members that the location, print and roof parts of ModPVscout (ModPVscout.19, .58, .70) ask for.
 Partial Public Module ModPVscout
+
+    ''' <summary>Namensteil der Standortdateien zwischen Standort-ID (mit Lieferant) und Dateierweiterung: jeder Name.</summary>
+    Public Const Standortdateiname As String = "*"
 
     ''' <summary>Vor dem Druck den Druckdialog zeigen.</summary>
     Public MustPrintDialog As Boolean = True
