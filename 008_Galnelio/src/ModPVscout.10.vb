@@ -177,9 +177,9 @@ Partial Public Module ModPVscout
     ' * To reopen the planation from Panel
     ' *********************************************************************************
     Public Sub oeffneProjekt(ByVal sender As Object, ByVal p_func As FrmMain.reloadBereiche)
-        ' load stays True while the project opens. p_func only runs if OpenProjekt succeeds.
+        ' load stays True while the project opens. p_func only runs if OpenProject succeeds.
         load = True
-        If OpenProjekt() Then
+        If OpenProject() Then
             p_func(g_dlgMain.Bereiche)
         End If
         g_dlgMain.navRegisterkarten.SelectID("Fehler beim Speichern", False)
@@ -191,7 +191,7 @@ Partial Public Module ModPVscout
     ' *********************************************************************************
     Public Sub oeffneProjektMitName(ByVal sender As Object, ByVal p_func As FrmMain.reloadBereiche, ByVal p_str As String)
         load = True
-        If OpenProjekt(p_str, False) Then
+        If OpenProject(p_str, False) Then
             p_func(g_dlgMain.Bereiche)
         End If
         load = False

@@ -1,4 +1,4 @@
-' Module members that the location, print and roof parts of ModPVscout (ModPVscout.19, .58, .70) ask for.
+' Module members that the location, print and roof parts of ModPVscout (ModPVscout.19, .58, .70, ModPVscout_Datenbanken) ask for.
 Partial Public Module ModPVscout
 
     ''' <summary>Namensteil der Standortdateien zwischen Standort-ID (mit Lieferant) und Dateierweiterung: jeder Name.</summary>
@@ -24,5 +24,12 @@ Partial Public Module ModPVscout
     Public Function IstMehrereDaecherFreigeschaltet() As Boolean
         Return Not ModMelvaToLizenz.isGestellversionVersion()
     End Function
+
+    ''' <summary>
+    ''' Lädt die Datenbank der Projektstandorte (Rohdaten), die getRohdatenAusDB und getAngenaeherteRohdatenAusDB lesen.
+    ''' </summary>
+    Private Sub ladeDatenbanken()
+        getStandorteProjektDatabase()
+    End Sub
 
 End Module
