@@ -1,4 +1,4 @@
-' Module members that the location, print and roof parts of ModPVscout (ModPVscout.19, .58, .70, ModPVscout_Datenbanken) ask for.
+' Module members that the location, print and roof parts of ModPVscout (ModPVscout.19, .58, .70, ModPVscout_Datenbanken, PVscout/ModPVscout.8) ask for.
 Partial Public Module ModPVscout
 
     ''' <summary>Namensteil der Standortdateien zwischen Standort-ID (mit Lieferant) und Dateierweiterung: jeder Name.</summary>
@@ -31,5 +31,20 @@ Partial Public Module ModPVscout
     Private Sub ladeDatenbanken()
         getStandorteProjektDatabase()
     End Sub
+
+    ''' <summary>Die Schwelle der AC-Schieflast (kVA) aus den Einstellungen.</summary>
+    Public Function ACSchieflastSchwelle_kVA(ByVal p_Settings As Galnelio.Settings) As Decimal
+        Return p_Settings.MaximalePhasenSchieflastManuellWert
+    End Function
+
+    ''' <summary>Die phasenseitige Schieflast wird ignoriert, wenn die Einstellungen sie nicht beachten.</summary>
+    Public Function CheckPhasenseitigeSchieflast(ByVal p_Settings As Galnelio.Settings) As Boolean
+        Return Not p_Settings.MaximalePhasenSchieflastBeachten
+    End Function
+
+    ''' <summary>Die Grenze nach Norm gilt, wenn die Schieflast beachtet und nicht von Hand vorgegeben wird.</summary>
+    Public Function SchieflastGrenzeNachNorm(ByVal p_Settings As Galnelio.Settings) As Boolean
+        Return p_Settings.MaximalePhasenSchieflastBeachten AndAlso Not p_Settings.MaximalePhasenSchieflastManuell
+    End Function
 
 End Module
