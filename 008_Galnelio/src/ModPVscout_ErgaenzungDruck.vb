@@ -47,4 +47,12 @@ Partial Public Module ModPVscout
         Return p_Settings.MaximalePhasenSchieflastBeachten AndAlso Not p_Settings.MaximalePhasenSchieflastManuell
     End Function
 
+    ''' <summary>True, wenn eine Netzwerkverbindung eingerichtet ist.</summary>
+    Public Function IstInternetVerbindungVorhanden() As Boolean
+        Return Galnelio.Web.ModWeb.InternetConnectionAvailableOverWinAPI()
+    End Function
+
+    ''' <summary>Die Texte eines neu gesetzten Standorts (Bezeichnung, Beschreibung): leer, wie die Programmeinstellungen sie setzen.</summary>
+    Private ReadOnly StandortText As String = String.Empty
+
 End Module
