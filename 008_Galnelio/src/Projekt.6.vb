@@ -111,7 +111,7 @@ Partial Public Class Projekt
         ' A zero result, including when no combination object exists, falls back to the stored
         ' total.
         If pvleistung_kW = 0 Then
-            pvleistung_kW = Me.gesamtePVLeistung_kW
+            pvleistung_kW = Me.Anlagenleistung_kWp
         End If
 
         Return pvleistung_kW

@@ -204,29 +204,29 @@ Partial Public Class Projekt
     Public Function getDatumFuerDenAusdruck() As DateTime
         Dim aktUmsetzungDatum As DateTime = DateTime.Now
         ' Without header data, or with a date type not listed below, the current time is used.
-        If Me.Kopfdaten IsNot Nothing Then
+        If Me.Projektdaten IsNot Nothing Then
             Select Case CType(CType(Me, [Interface].Projekt.IModel).getTypDesDatumsFuerDruck, Typ.ArtenVonDatum)
                 Case Typ.ArtenVonDatum.CHANGE
                     ' Year 1 is the DateTime default, meaning the date was never set. In that case
                     ' the current time stays in place.
-                    If Me.Kopfdaten.Aenderungsdatum.Year <> 1 Then
+                    If Me.Projektdaten.DatumAenderung.Year <> 1 Then
 
-                        aktUmsetzungDatum = Me.Kopfdaten.Aenderungsdatum
+                        aktUmsetzungDatum = Me.Projektdaten.DatumAenderung
 
                     End If
                 ' The creation date and the user's date are taken without the year-1 check, so an
                 ' unset value is printed as it is.
                 Case Typ.ArtenVonDatum.CREATE
-                    aktUmsetzungDatum = Me.Kopfdaten.Erstellungsdatum
+                    aktUmsetzungDatum = Me.Projektdaten.DatumErstellung
                 Case Typ.ArtenVonDatum.PRINT
-                    If Me.Kopfdaten.Druckdatum.Year <> 1 Then
+                    If Me.Projektdaten.DatumDruck.Year <> 1 Then
 
-                        aktUmsetzungDatum = Me.Kopfdaten.Druckdatum
+                        aktUmsetzungDatum = Me.Projektdaten.DatumDruck
 
                     End If
                 Case Typ.ArtenVonDatum.USER
 
-                    aktUmsetzungDatum = Me.Kopfdaten.UmsetzungswunschDatan
+                    aktUmsetzungDatum = Me.Projektdaten.DatumBenutzerdefiniert
 
             End Select
         End If
