@@ -33,9 +33,9 @@ Partial Public Class Projekt
                                                 ByVal p_stuecklisteNeuBerechnen As Boolean) As Decimal
 
         Dim returnGesamtpreis As Decimal = 0
-        If getBillOfMaterials(g_projekt, p_DachID, p_FeldID, p_stuecklisteNeuBerechnen) IsNot Nothing Then
-            If getBillOfMaterials(g_projekt, p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items IsNot Nothing Then
-                For Each stuecklisteZeile As Galnelio.Stueckliste.BillOfMaterialsItem In getBillOfMaterials(g_projekt, p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items
+        If g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen) IsNot Nothing Then
+            If g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items IsNot Nothing Then
+                For Each stuecklisteZeile As Galnelio.Stueckliste.BillOfMaterialsItem In g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items
                     ' Each row adds its negative-option unit price, net total and optional unit
                     ' price, e.g. 0 + 120.50 + 10.00 = 130.50; a missing list or item collection
                     ' yields 0.
@@ -247,12 +247,12 @@ Partial Public Class Projekt
     Public Function getStuecklisteAngebot() As Galnelio.Stueckliste.BillOfMaterials
         ' Both the offer list and the order list are built with identical arguments and force a
         ' recalculation on each call.
-        Return getBillOfMaterials(Me, -1, -1, True)
+        Return Me.getStuecklisteByID(-1, -1, True)
     End Function
 
     ''' <summary>Stückliste</summary>
     Public Function getStuecklisteBestellung() As Galnelio.Stueckliste.BillOfMaterials
-        Return getBillOfMaterials(Me, -1, -1, True)
+        Return Me.getStuecklisteByID(-1, -1, True)
     End Function
 
 #End Region ' API
