@@ -152,7 +152,7 @@ Namespace Galnelio.PVGenerator
                             Exit Select
                         Case "Technologie"
                             Me.m_Technologie = New Galnelio.Typ.Zellen
-                            Me.m_Technologie.ReadXml(reader)
+                            Me.m_Technologie = CType([Enum].Parse(GetType(Galnelio.Typ.Zellen), reader.ReadElementString), Galnelio.Typ.Zellen)
                             Exit Select
                         Case "Rahmen"
                             Me.m_Rahmen = New Galnelio.Typ.PVModulrahmen
@@ -238,10 +238,10 @@ Namespace Galnelio.PVGenerator
 
             ' Object-valued fields that are Nothing are left out entirely. On reading, such a
             ' field then keeps its prior value instead of becoming Nothing.
-            If Not Me.m_Technologie Is Nothing Then
+            If [Enum].IsDefined(GetType(Zellen), Me.m_Technologie) Then
 
                 writer.WriteStartElement("Technologie")
-                Me.m_Technologie.WriteXml(writer)
+                writer.WriteString(Me.m_Technologie.ToString)
                 writer.WriteEndElement()
             End If
             If Not Me.m_Rahmen Is Nothing Then
@@ -325,7 +325,7 @@ Namespace Galnelio.PVGenerator
                        ByVal p_Laenderfreigabe As Galnelio.Artikel.Laenderfreigabe.Land, _
                        ByVal p_nurZenlalioArtikelAnzeigen As Boolean)
 
-            m_Technologie = CType(p_Technologie.Copy, Galnelio.Typ.Zellen)                        'Technologie
+            m_Technologie = p_Technologie                        'Technologie
             m_Rahmen = CType(p_Rahmen.Copy, Galnelio.Typ.PVModulrahmen)                                  'Rahmen
             m_LeistungsBereich_Von_Wp = p_LeistungsBereich_Von_Wp   'Leistung von
             m_LeistungsBereich_Bis_Wp = p_LeistungsBereich_Bis_Wp   'Leistung bis
@@ -811,7 +811,7 @@ Namespace Galnelio.PVGenerator
                 Dim _Technologie As New System.Collections.Generic.List(Of Galnelio.Artikel.PVModul)
 
                 For Each _modul As Galnelio.Artikel.PVModul In (p_ListPVModule)
-                    If Zellen.Equals(Me.Technologie, _modul.Zelltechnologie) Then
+                    If Zellen.Equals(Me.Technologie, _modul.Technologie) Then
                         _Technologie.Add(_modul)
                     End If
                 Next
