@@ -789,14 +789,14 @@ Partial Public Class Projekt
                     ' below.
                     If GestellS IsNot Nothing AndAlso GestellS.PVModul Is Nothing Then
                         SubGestellChanged = True
-                        GestellS.PVModul = CType(CType(DachZeichnung.PVModul, ICloneable(Of Galnelio.[Interface].Zeichnung.IPVModul)).Clone(), Galnelio.Artikel.PVModul)
+                        GestellS.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
                     End If
 
                     'nochmalsSubmodul in teilmodule übertragen-> keine PVModulliste=> Modul für alle!!!
                     Dim GestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = TryCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
                     If GestellCalnovia IsNot Nothing AndAlso GestellCalnovia.PVModul Is Nothing Then
                         SubGestellChanged = True
-                        GestellCalnovia.PVModul = CType(CType(DachZeichnung.PVModul, ICloneable(Of Galnelio.[Interface].Zeichnung.IPVModul)).Clone(), Galnelio.Artikel.PVModul)
+                        GestellCalnovia.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
 
                     End If
 
@@ -826,7 +826,7 @@ Partial Public Class Projekt
                     Dim GestellRallaTix As PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix = TryCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
                     If GestellRallaTix IsNot Nothing AndAlso GestellRallaTix.PVModul Is Nothing Then
                         SubGestellChanged = True
-                        GestellRallaTix.PVModul = CType(CType(DachZeichnung.PVModul, ICloneable(Of Galnelio.[Interface].Zeichnung.IPVModul)).Clone(), Galnelio.Artikel.PVModul)
+                        GestellRallaTix.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
                     End If
 
 
