@@ -25,6 +25,18 @@ Namespace Galnelio.ERP
             End Set
         End Property
 
+        ''' <summary>Die ERP-Schnittstelle, mit der das Programm gestartet wurde.</summary>
+        Public ReadOnly Property Schnittstelle As Partner
+            Get
+                Return m_Partner
+            End Get
+        End Property
+
+        ''' <summary>Wert des Startparameters p_Parameter (ModPVscout.getNamedParameter).</summary>
+        Public Function getParameter(ByVal p_Parameter As Parametertyp) As String
+            Return getNamedParameter(p_Parameter)
+        End Function
+
         ''' <summary>
         ''' Sets Partner only on an exact, case-sensitive key match. Otherwise the previous Partner
         ''' stays. args must not be Nothing, as ContainsKey throws on a null key.

@@ -47,5 +47,24 @@ Public Class Partner
     Public Function isStepAhead() As Boolean
         Return m_Partner = ERPPartner.StepAhead
     End Function
+
+    ''' <summary>Die Schnittstelle liefert OrderData (QuavitecSharp).</summary>
+    Public ReadOnly Property IstOrderData As Boolean
+        Get
+            Return isQuavitecSharp()
+        End Get
+    End Property
+
+    Public ReadOnly Property IstVellemex As Boolean
+        Get
+            Return isVellemex()
+        End Get
+    End Property
+
+    Public ReadOnly Property IstStepAhead As Boolean
+        Get
+            Return isStepAhead()
+        End Get
+    End Property
 End Class
 End Namespace
