@@ -65,7 +65,7 @@ Partial Public Class RoofElemente
             ' reihenFolge and UNTID. Otherwise nothing is rebuilt after the deletion above.
             If pvmodul1.reihenFolge = pvmodul2.reihenFolge AndAlso pvmodul1.PVModulIdentifikation.UNTID = pvmodul2.PVModulIdentifikation.UNTID Then
 
-                r = pvmodul1.AuslegungsRichtung
+                r = pvmodul1.StrangVerschaltungAuslegungsRichtung
 
                 ' With no stored direction on the module, the direction is taken from the
                 ' currently selected cables.

@@ -54,12 +54,12 @@ Partial Public Class RoofElemente
         listXKey = New List(Of Integer)
         hReiheVonOben = New SortedList(Of Integer, Boolean)
         hSelektierteModule = getSelectedPVModule()
-        ' The start direction comes only from the first selected module's Auslegungsrichtung.
+        ' The start direction comes only from the first selected module's StrangVerschaltungAuslegungsRichtung.
         ' With no selection, it stays OBEN.
         hRichtung = Richtung.OBEN
 
         If hSelektierteModule IsNot Nothing AndAlso hSelektierteModule.Count > 0 Then
-            If hSelektierteModule(0).Auslegungsrichtung = Richtung.UNTEN Then
+            If hSelektierteModule(0).StrangVerschaltungAuslegungsRichtung = Richtung.UNTEN Then
                 hRichtung = Richtung.UNTEN
             End If
         End If
@@ -147,7 +147,7 @@ Partial Public Class RoofElemente
                 ' contiguous. A module without a control is still removed below.
                 If hModulControl IsNot Nothing Then
                     hModulControl.setStrangPosition(hNummer)
-                    hModulControl.Auslegungsrichtung = Richtung.LINKS
+                    hModulControl.StrangVerschaltungAuslegungsRichtung = Richtung.LINKS
                     hNummer += 1
                 End If
 
@@ -206,7 +206,7 @@ Partial Public Class RoofElemente
 
             ' Every selected module is reset to OBEN before numbering, including any that end
             ' up unnumbered.
-            it.Auslegungsrichtung = Richtung.OBEN
+            it.StrangVerschaltungAuslegungsRichtung = Richtung.OBEN
         Next
 
         ' hIndexListe holds each X once, in first-seen order. Sorting makes the rows run from
@@ -282,7 +282,7 @@ Partial Public Class RoofElemente
                 For Each hPVModul As PVModul In ListePVModule
                     If hPVModul.ModulNr = hModul.ModulNr Then
                         hPVModul.setStrangPosition(hNummer)
-                        hPVModul.Auslegungsrichtung = Richtung.OBEN
+                        hPVModul.StrangVerschaltungAuslegungsRichtung = Richtung.OBEN
                         hNummer += 1
                         Exit For
                     End If

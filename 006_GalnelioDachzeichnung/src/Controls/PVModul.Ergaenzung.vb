@@ -770,15 +770,6 @@ Partial Class PVModul
         End Set
     End Property
 
-    Public Property Auslegungsrichtung As Galnelio.Typ.Richtung
-        Get
-            Return Me.StrangVerschaltungAuslegungsRichtung
-        End Get
-        Set(ByVal value As Galnelio.Typ.Richtung)
-            Me.StrangVerschaltungAuslegungsRichtung = value
-        End Set
-    End Property
-
 
     ''' <summary>Takes back the marking of the module.</summary>
     Public Sub reSetHighLight()
