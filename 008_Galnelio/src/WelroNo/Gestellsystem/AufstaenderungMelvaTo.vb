@@ -10,6 +10,9 @@ Namespace PVscout.Gestellsystem
     Partial Public Class AufstaenderungMelvaTo
         Inherits BasisGestellsystem
         Implements IZweidimensionalesGestell
+        Private m_SonnenEinfallswinkel_Grad As Decimal
+        Private m_Aufstaenderungswinkel_Grad As Decimal
+        Private m_Dachneigung_Grad As Decimal
 
         Public Property Sonneneinfallswinkwel_Grad As Decimal
             Get

@@ -13,6 +13,9 @@ Namespace PVscout.Gestellsystem.Calnovia
   Partial Public Class AluGrid100
     Inherits BasisGestellsystem
     Implements IEindimensionalesGestellsystem
+      Private m_AnzahlGrundtraegerVerbinder As Integer
+      Private m_BerechnenGrundtraegerVerbinder As Boolean
+      Private m_Berechnungen As Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen
 
 
     ''' <summary>

@@ -14,6 +14,10 @@ Namespace PVscout.Gestellsystem.Calnovia
     Partial Public Class ZweilaigigesKlemmsystem
         Inherits BasisGestellCalnovia
         Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
+        Private m_AnzahlGrundtraegerVerbinder As Integer
+        Private m_AnzahlModultraegerVerbinder As Integer
+        Private m_BerechnenGrundtraegerVerbinder As Boolean
+        Private m_BerechnenModultraegerVerbinder As Boolean
 
 #Region "Konstruktoren Dekonstruktoren"
 

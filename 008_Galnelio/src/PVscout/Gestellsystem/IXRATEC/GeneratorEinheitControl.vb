@@ -6,6 +6,7 @@ Imports Galnelio.Dachzeichnung.Data
 Namespace PVscout.Gestellsystem.IXRATEC
     Public Class GeneratorEinheitControl
         Inherits BasisEinheit
+        Private m_ObjekteInitialisiert As Boolean
         Private m_LinkerNachbar As GeneratorEinheitControl
         Private m_RechterNachbar As GeneratorEinheitControl
         Private m_ObererNachbar As GeneratorEinheitControl

@@ -12,6 +12,8 @@ Namespace PVscout.Gestellsystem.IXRATEC
 Partial Public Class ReJectBaSuedAufstaenderung
     Inherits BasisGestellIXRATEC
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_ReJectBaSuedAufstaenderungsWinkel As Decimal
 
     Public Property Sonneneinfallswinkwel_Grad As Integer
         Get

@@ -8,6 +8,11 @@ Namespace PVscout.Gestellsystem.IXRATEC
     Partial Public Class ReLayEinlagig
         Inherits BasisGestellIXRATEC
         Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
+        Private m_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
+        Private m_Klemmsystem As Global.IXRATEC.Typ.Klemmsystem
+        Private m_MaterialArt As Galnelio.Typ.Materialart
+        Private m_Schienentyp As Global.IXRATEC.Typ.Schienentyp
+        Private m_TrapezAktiv As Boolean
 
 #Region "Initialisierer"
 

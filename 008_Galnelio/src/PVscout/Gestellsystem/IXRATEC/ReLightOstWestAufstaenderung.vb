@@ -14,6 +14,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 Partial Public Class ReLightOstWestAufstaenderung
     Inherits BasisGestellIXRATEC
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    Private m_AufstaenderungWinkel As Integer
 
 #Region "public"
 

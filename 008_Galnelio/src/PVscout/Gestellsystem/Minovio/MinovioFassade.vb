@@ -8,6 +8,7 @@ Namespace PVscout.Gestellsystem.Minovio
     Partial Public Class MinovioFassade
         Inherits BasisGestellMinovio
         Implements IEindimensionalesGestellsystem
+        Private m_AufstaenderungsWinkel As Decimal
 
 #Region "Eigenschaften (implementiert)"
 

@@ -9,6 +9,9 @@ Imports Obrotor.Typ
 Namespace PVscout.Gestellsystem.Obrotor
 Partial Public Class Mach1FastWestAufstaenderungOstWest
     Inherits BasisGestellObrotor : Implements IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_AufstaenderungWinkel As Decimal
+    Private m_BreiteRevisionsgang_mm As Double
 
 #Region "Properties"
 

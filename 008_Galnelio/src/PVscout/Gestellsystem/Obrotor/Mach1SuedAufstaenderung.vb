@@ -4,6 +4,8 @@ Namespace PVscout.Gestellsystem.Obrotor
 Partial Public Class Mach1SuedAufstaenderung
     Inherits BasisGestellObrotor
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_AufstaenderungsWinkel As Decimal
 
     Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, _
             ByVal p_Winddruck_kN_pro_m2 As Decimal, _

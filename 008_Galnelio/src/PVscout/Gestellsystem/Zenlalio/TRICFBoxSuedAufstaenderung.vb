@@ -12,6 +12,19 @@ Namespace PVscout.Gestellsystem.Zenlalio
 Partial Public Class TRICFboxSuedAufstaenderung
     Inherits BasisGestellZenlalio
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_Verschattungswickel_Grad As Double
+    Private m_Reihenabstand_m As Double
+    Private m_BautenschutzAlu As Boolean
+    Private m_BallastProBoxEckKlein As Double
+    Private m_BallastProBoxRandKlein As Double
+    Private m_BallastProBoxStoerKlein As Double
+    Private m_BallastProBoxNormalKlein As Double
+    Private m_BallastProBoxEckGross As Double
+    Private m_BallastProBoxRandGross As Double
+    Private m_BallastProBoxStoerGross As Double
+    Private m_BallastProBoxNormalGross As Double
+    Private m_TRICFBoxSuedAufstaenderungsWinkel As Decimal
 
 
 #Region "Properties"

@@ -9,6 +9,20 @@ Namespace PVscout.Gestellsystem.Zenlalio
     ''' <remarks></remarks>
     Partial Public Class TRICFboxOstWestAufstaenderung
         Inherits BasisGestellZenlalio : Implements IEindimensionalesGestellsystem
+        Private m_SonnenEinfallswinkel_Grad As Integer
+        Private m_Verschattungswickel_Grad As Double
+        Private m_Reihenabstand_m As Double
+        Private m_BreiteRevisionsgang_mm As Double
+        Private m_BautenschutzAlu As Boolean
+        Private m_BallastProBoxEckKlein As Double
+        Private m_BallastProBoxRandKlein As Double
+        Private m_BallastProBoxStoerKlein As Double
+        Private m_BallastProBoxNormalKlein As Double
+        Private m_BallastProBoxEckGross As Double
+        Private m_BallastProBoxRandGross As Double
+        Private m_BallastProBoxStoerGross As Double
+        Private m_BallastProBoxNormalGross As Double
+        Private m_TRICFBoxOstWestAufstaenderungsWinkel As Integer
 
 #Region "Properties"
 

@@ -9,6 +9,12 @@ Namespace PVscout.Gestellsystem.Zenlalio
    Partial Public Class TRICFduoOstWestAufstaenderung
       Inherits BasisGestellZenlalio
       Implements IEindimensionalesGestellsystem
+       Private m_SonnenEinfallswinkel_Grad As Integer
+       Private m_Verschattungswickel_Grad As Double
+       Private m_Reihenabstand_m As Double
+       Private m_BreiteRevisionsgang_mm As Double
+       Private m_BautenschutzAlu As Boolean
+       Private m_AufstaenderungWinkel As Decimal
 
       Public Property Sonneneinfallswinkwel_Grad As Integer
          Get

@@ -7,6 +7,11 @@ Imports Galnelio
 
 Namespace PVscout.Gestellsystem.Zenlalio
 Partial Public Class TRICFduoSuedAufstaenderung : Inherits BasisGestellZenlalio : Implements IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_Verschattungswickel_Grad As Double
+    Private m_Reihenabstand_m As Double
+    Private m_BautenschutzAlu As Boolean
+    Private m_TRICFduoSuedAufstaenderungsWinkel As Integer
 
 #Region "Properties"
 

@@ -4,6 +4,8 @@ Namespace PVscout.Gestellsystem.elmenia
     Partial Public Class SuedAufstaenderung
         Inherits BasisGestellelmenia
         Implements IEindimensionalesGestellsystem
+        Private m_AufstaenderungsWinkel As Integer
+        Private m_BautenschutzAlu As Boolean
 
         Public Property Sonneneinfallswinkwel_Grad() As Integer
             Get

@@ -4,6 +4,9 @@ Namespace PVscout.Gestellsystem.MiveTro
 Partial Public Class Aufstaenderung
     Inherits BasisGestellMiveTro
     Implements IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_AufstaenderungsWinkel As Decimal
+    Private m_SeitenblechVerwenden As Boolean
 
 #Region "Schienen"
 
