@@ -42,7 +42,7 @@ Namespace PVscout.Dachzeichnung
             writeXMLvalue(p_writer, "WarInUserDachzeichnung", m_WarInUserDachzeichnung)
             ' The full type name is written together with the object, since the field can hold any
             ' subclass of BaseGestellsystem.
-            If Not m_BaseGestellsystem Is Nothing Then MyBase.writeXML(m_BaseGestellsystem, p_writer, "BaseGestellsystem", m_BaseGestellsystem.GetType().FullName)
+            If Not m_BaseGestellsystem Is Nothing Then Me.writeXML(m_BaseGestellsystem, p_writer, "BaseGestellsystem", m_BaseGestellsystem.GetType().FullName)
 
             'Besonders für Montaevent Gestellsystem
             '--------------------------------------

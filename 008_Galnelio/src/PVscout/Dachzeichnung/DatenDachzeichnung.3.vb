@@ -18,7 +18,7 @@ Namespace PVscout.Dachzeichnung
                     ' MyBase.Dachart is assigned. A default mounting system is picked only when
                     ' none is set or the roof switches between flat and pitched. A change within
                     ' the same class keeps the current system.
-                    If Me.Gestellsystem Is Nothing OrElse (Me.istFlachdachart(value) AndAlso Me.istSchraegdachart(Me.Dachart)) OrElse (Me.istSchraegdachart(value) AndAlso Me.istFlachdachart(Me.Dachart)) Then
+                    If Me.Gestellsystem Is Nothing OrElse (Me.istFlachDach(value) AndAlso Me.istSchraegdach(Me.Dachart)) OrElse (Me.istSchraegdach(value) AndAlso Me.istFlachDach(Me.Dachart)) Then
                         Me.Gestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(Me)
                     End If
                 End If

@@ -250,14 +250,14 @@ Namespace PVscout.Dachzeichnung
             Return Me.Dachart = Dachart.FLACHDACH AndAlso False
         End Function
 
-        Private Function istSchraegdach(ByVal value As Dachart)
+        Public Function istSchraegdach(ByVal value As Dachart)
             If (value = Dachart.KRUEPPELWALMDACH) OrElse (value = Dachart.PULTDACH) OrElse (value = Dachart.SATTELDACH) OrElse (value = Dachart.WALMDACH) OrElse (value = Dachart.SCHLEPPDACH) OrElse (value = Dachart.DREIECKDACH) Then
                 Return True
             End If
             Return False
         End Function
 
-        Private Function istFlachDach(ByVal art As Dachart)
+        Public Function istFlachDach(ByVal art As Dachart)
             If art = Dachart.FLACHDACH Then
                 Return True
             End If

@@ -32,7 +32,7 @@ Namespace PVscout.Dachzeichnung
         Private m_DachAbmessung_c_mm As Decimal
         Private m_DachAbmessung_d_mm As Decimal
         Private m_DachAbmessung_e_mm As Decimal
-        Private m_BaseGestellsystem As Global.BaseGestellsystem
+        Private m_BaseGestellsystem As Global.PVscout.Dachzeichnung.BaseGestellsystem
         Private m_Blechdicke_mm As Decimal
         Private m_Stahlqualitaet As String
         Private m_ModulfeldInfoAluGrid As List(Of Galnelio.Dachzeichnung.Data.Modulfield)

@@ -1,0 +1,562 @@
+Imports System.Xml
+Imports System.Drawing
+
+Namespace PVscout.Dachzeichnung
+
+    ''' <summary>
+    ''' Die Werte der Dachzeichnung unter den Namen, unter denen Gestellsysteme, Masken, Druck und
+    ''' Projekt sie lesen. Was die Basis (Galnelio.Dachzeichnung.Data.Dachzeichnung) oder diese Klasse
+    ''' schon hält, wird dorthin weitergereicht; der Rest sind die Werte der Dachdaten selbst.
+    ''' </summary>
+    Partial Public Class DatenDachzeichnung
+
+#Region "Das aktuelle Dach"
+
+        ''' <summary>Das im Projekt gewählte Dach.</summary>
+        Public Shared ReadOnly Property Aktuell As DatenDachzeichnung
+            Get
+                Return ModPVscout.getAktuellesDach()
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property AktuelleDaten As DatenDachzeichnung
+            Get
+                Return ModPVscout.getAktuellesDach()
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Instanz As DatenDachzeichnung
+            Get
+                Return ModPVscout.getAktuellesDach()
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Instance As DatenDachzeichnung
+            Get
+                Return ModPVscout.getAktuellesDach()
+            End Get
+        End Property
+
+        Public Shared Function GetInstance() As DatenDachzeichnung
+            Return ModPVscout.getAktuellesDach()
+        End Function
+
+        Public Shared Function getInstanz() As DatenDachzeichnung
+            Return ModPVscout.getAktuellesDach()
+        End Function
+
+        Public Shared Function getAktuelleDaten() As DatenDachzeichnung
+            Return ModPVscout.getAktuellesDach()
+        End Function
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+#End Region
+
+#Region "Gestellsystem"
+
+        ''' <summary>Der Gestellsystem-Hersteller mit seinen Einstellungen (BaseGestellsystem).</summary>
+        Public Property DatenDachzeichnung As BaseGestellsystem
+            Get
+                Return Me.BaseGestellsystem
+            End Get
+            Set(value As BaseGestellsystem)
+                Me.BaseGestellsystem = value
+            End Set
+        End Property
+
+        Public Property BasisGestellsystem As BaseGestellsystem
+            Get
+                Return Me.BaseGestellsystem
+            End Get
+            Set(value As BaseGestellsystem)
+                Me.BaseGestellsystem = value
+            End Set
+        End Property
+
+        Public ReadOnly Property BaseGestell As BaseGestellsystem
+            Get
+                Return Me.BaseGestellsystem
+            End Get
+        End Property
+
+        Public ReadOnly Property GestellsystemDefinition As BaseGestellsystem
+            Get
+                Return Me.BaseGestellsystem
+            End Get
+        End Property
+
+        Public ReadOnly Property Dachbefestiger As BaseGestellsystem
+            Get
+                Return Me.BaseGestellsystem
+            End Get
+        End Property
+
+        Public Function getOrigin() As BaseGestellsystem
+            Return Me.BaseGestellsystem
+        End Function
+
+        ''' <summary>Das gelegte Gestellsystem (IGestellsystem der Basis).</summary>
+        Public Property Gestell As Galnelio.[Interface].Gestellsystem.IGestellsystem
+            Get
+                Return Me.Gestellsystem
+            End Get
+            Set(value As Galnelio.[Interface].Gestellsystem.IGestellsystem)
+                Me.Gestellsystem = value
+            End Set
+        End Property
+
+        Public ReadOnly Property Traeger As Galnelio.[Interface].Gestellsystem.IGestellsystem
+            Get
+                Return Me.Gestellsystem
+            End Get
+        End Property
+
+        Public Property GestellsystemAbstand As Decimal
+        Public Property VersatzbrettProzent As Decimal
+        Public Property PVModulFolge As Integer
+        Public Property Gestellhoehe As Double
+        Public Property GestellTyp As Object
+        Public Property Montagesystem As Object
+        Public Property IstZweilagig As Boolean
+        Public Property IstAufgestaendert As Boolean
+        Public Property Aufstaenderungswinkel As Integer
+        Public Property Generator As Object
+        Public Property ListeBefestigungspunkte As List(Of Galnelio.Dachzeichnung.Data.RafterPoint)
+        Public Property Unterkonstruktion As Object
+
+        Public Function getUnterkonstruktion() As Object
+            Return Me.Unterkonstruktion
+        End Function
+
+#End Region
+
+#Region "Dach"
+
+        Public Property Dachneigung As Integer
+            Get
+                Return Me.DachNeigung_grad
+            End Get
+            Set(value As Integer)
+                Me.DachNeigung_grad = value
+            End Set
+        End Property
+
+        Public Property Neigung As Integer
+            Get
+                Return Me.DachNeigung_grad
+            End Get
+            Set(value As Integer)
+                Me.DachNeigung_grad = value
+            End Set
+        End Property
+
+        Public Property DachneigungGrad As Integer
+            Get
+                Return Me.DachNeigung_grad
+            End Get
+            Set(value As Integer)
+                Me.DachNeigung_grad = value
+            End Set
+        End Property
+
+        Public Property DachartID As Galnelio.Typ.Dachart
+            Get
+                Return Me.Dachart
+            End Get
+            Set(value As Galnelio.Typ.Dachart)
+                Me.Dachart = value
+            End Set
+        End Property
+
+        Public Property Typ As Galnelio.Typ.Dachkonstruktion
+            Get
+                Return Me.DachKonstruktion
+            End Get
+            Set(value As Galnelio.Typ.Dachkonstruktion)
+                Me.DachKonstruktion = value
+            End Set
+        End Property
+
+        Public Property DachkonstruktionTyp As Galnelio.Typ.Dachkonstruktion
+            Get
+                Return Me.DachKonstruktion
+            End Get
+            Set(value As Galnelio.Typ.Dachkonstruktion)
+                Me.DachKonstruktion = value
+            End Set
+        End Property
+
+        Public Property Konstruktion As Galnelio.Typ.Dachkonstruktion
+            Get
+                Return Me.DachKonstruktion
+            End Get
+            Set(value As Galnelio.Typ.Dachkonstruktion)
+                Me.DachKonstruktion = value
+            End Set
+        End Property
+
+        Public Function GetDachkonstruktion() As Galnelio.Typ.Dachkonstruktion
+            Return Me.DachKonstruktion
+        End Function
+
+        Public Property Dachdeckung As Galnelio.Typ.Dacheindeckung
+            Get
+                Return Me.Dacheindeckung
+            End Get
+            Set(value As Galnelio.Typ.Dacheindeckung)
+                Me.Dacheindeckung = value
+            End Set
+        End Property
+
+        Public Property Eindeckung As Galnelio.Typ.Dacheindeckung
+            Get
+                Return Me.Dacheindeckung
+            End Get
+            Set(value As Galnelio.Typ.Dacheindeckung)
+                Me.Dacheindeckung = value
+            End Set
+        End Property
+
+        Public Function GetDacheindeckung() As Galnelio.Typ.Dacheindeckung
+            Return Me.Dacheindeckung
+        End Function
+
+        Public ReadOnly Property IstTrapezblechdach As Boolean
+            Get
+                Return Me.istTrapez
+            End Get
+        End Property
+
+        Public Property Material As Galnelio.Typ.Materialart
+            Get
+                Return Me.Materialart
+            End Get
+            Set(value As Galnelio.Typ.Materialart)
+                Me.Materialart = value
+            End Set
+        End Property
+
+        Public Property BasisMaterial As Galnelio.Typ.Materialart
+            Get
+                Return Me.Materialart
+            End Get
+            Set(value As Galnelio.Typ.Materialart)
+                Me.Materialart = value
+            End Set
+        End Property
+
+        Public Property Bezeichnung As String
+            Get
+                Return Me.Name
+            End Get
+            Set(value As String)
+                Me.Name = value
+            End Set
+        End Property
+
+        Public Property Dachname As String
+            Get
+                Return Me.Name
+            End Get
+            Set(value As String)
+                Me.Name = value
+            End Set
+        End Property
+
+        Public Property DachID As Integer
+            Get
+                Return Me.ID
+            End Get
+            Set(value As Integer)
+                Me.ID = value
+            End Set
+        End Property
+
+        Public Property DachNummer As Integer
+        Public Property NummerIntern As Integer
+        Public Property Nummer As Integer
+        Public Property Index As Integer
+        Public Property Dach As Object
+
+        Public Function getDach() As Object
+            Return Me.Dach
+        End Function
+
+        Public Property Dachlaenge As Decimal
+            Get
+                Return Me.DachAbmessung_a_mm
+            End Get
+            Set(value As Decimal)
+                Me.DachAbmessung_a_mm = value
+            End Set
+        End Property
+
+        Public Property DachLaenge_mm As Decimal
+            Get
+                Return Me.DachAbmessung_a_mm
+            End Get
+            Set(value As Decimal)
+                Me.DachAbmessung_a_mm = value
+            End Set
+        End Property
+
+        Public Property Dachbreite As Decimal
+            Get
+                Return Me.DachAbmessung_b_mm
+            End Get
+            Set(value As Decimal)
+                Me.DachAbmessung_b_mm = value
+            End Set
+        End Property
+
+        Public Property Attikahoehe As Double
+            Get
+                Return Me.AttikaHoehe_m
+            End Get
+            Set(value As Double)
+                Me.AttikaHoehe_m = value
+            End Set
+        End Property
+
+        Public Property Dachhoehe_in_m As Double
+        Public Property HoeheUeberNN As Double
+        Public Property Azimut As Integer
+        Public Property Azimut_grad As Integer
+        Public Property DrehungDerZeichnungUmGrad As Integer
+        Public Property ManuelleDachausrichtung As Boolean
+        Public Property Modulausrichtungswinkel As Integer
+        Public Property ModuleDachkantenparallel As Boolean
+        Public Property Schneelast As Double
+        Public Property Windlast As Double
+        Public Property Windgeschwindigkeit As Double
+        Public Property Schneelastzone As Object
+        Public Property Windzone As Object
+        Public Property Gelaendekategorie As Object
+        Public Property BreiteAttika As Double
+        Public Property HoeheOberkanteAttika As Double
+        Public Property StandsortAdresse As String
+        Public Property Groesse As SizeF
+        Public Property BuegelGroesse As SizeF
+        Public Property Zoom As Single
+        Public Property Skalierungfaktor As Double
+        Public Property Querformat As Boolean
+        Public Property MiniModul As Galnelio.Artikel.PVModul
+
+        Public Function getDachhoehe_m() As Double
+            Return Me.Dachhoehe_in_m
+        End Function
+
+#End Region
+
+#Region "Ränder"
+
+        Public Sub setzeRandLinks_m(p_Rand_m As Double)
+            Me.RandLinks_m = p_Rand_m
+        End Sub
+
+        Public Sub setzeRandRechts_m(p_Rand_m As Double)
+            Me.RandRechts_m = p_Rand_m
+        End Sub
+
+        Public Sub setzeRandOben_m(p_Rand_m As Double)
+            Me.RandOben_m = p_Rand_m
+        End Sub
+
+        Public Sub setzeRandUnten_m(p_Rand_m As Double)
+            Me.RandUnten_m = p_Rand_m
+        End Sub
+
+        Public Function getMarginLinks_m() As Decimal
+            Return CDec(Me.RandLinks_m)
+        End Function
+
+        Public Function getMarginRechts_m() As Decimal
+            Return CDec(Me.RandRechts_m)
+        End Function
+
+        Public Function getMarginOben_m() As Decimal
+            Return CDec(Me.RandOben_m)
+        End Function
+
+        Public Function getMarginUnten_m() As Decimal
+            Return CDec(Me.RandUnten_m)
+        End Function
+
+        Public Property RandabstandOben As Double
+        Public Property RandabstandUnten As Double
+        Public Property RandabstandLinks As Double
+        Public Property RandabstandRechts As Double
+        Public Property RandabstandVertikal As Double
+        Public Property RandabstandHorizontal As Double
+        Public Property SchienenauskragunglinksInmm As Double
+        Public Property SchienenauskragungrechtsInmm As Double
+
+#End Region
+
+#Region "Dachkonstruktion"
+
+        Public Property AbstandDK_cm As Decimal
+            Get
+                Return Me.AbstandDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.AbstandDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        Public Property BreiteDK_cm As Decimal
+            Get
+                Return Me.BreiteDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.BreiteDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        Public Property AbstandInCM As Decimal
+            Get
+                Return Me.AbstandDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.AbstandDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        Public Property ErsterAbstandInCM As Decimal
+            Get
+                Return Me.AbstandErsteDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.AbstandErsteDachkonstruktion_cm = value
+            End Set
+        End Property
+
+#End Region
+
+#Region "Module und Belegung"
+
+        Public Property Modul As Galnelio.[Interface].Zeichnung.IPVModul
+            Get
+                Return Me.PVModul
+            End Get
+            Set(value As Galnelio.[Interface].Zeichnung.IPVModul)
+                Me.PVModul = value
+            End Set
+        End Property
+
+        Public Function getPVModul() As Galnelio.Artikel.PVModul
+            Return TryCast(Me.PVModul, Galnelio.Artikel.PVModul)
+        End Function
+
+        Public Function getPVModulAnzahl() As Integer
+            Return Me.getAnzahlModule()
+        End Function
+
+        Public ReadOnly Property AnzahlModule As Integer
+            Get
+                Return Me.getAnzahlModule()
+            End Get
+        End Property
+
+        Public ReadOnly Property getAnzahlSonderKabelStrangverschaltung As Integer
+            Get
+                Return Me.AnzahlSonderKabelStrangverschaltung
+            End Get
+        End Property
+
+        Public Property MeterAnschlusskabelNotwendigFuerStrangverschaltung As Double
+        Public Property StandardKabelLaengeAusLantetixCloud_m As Double
+        Public Property MinAbstandModulreihe As Double
+        Public Property MinAbstandModulfeldKeepOut As Double
+        Public Property StartPosition As Galnelio.Dachzeichnung.Typ.StartPosition
+        Public Property KeineModulbelegungMoeglich As Boolean
+        Public Property Rasterweite_mm As Double
+        Public Property NeigungSystemAbhaengig As Boolean
+        Public Property ManuellePufferZwischenUndHoeheHorizontaleAusr As Double
+        Public Property ManuellePufferZwischenUndHoeheVertikaleAusr As Double
+        Public Property DefaultHorizModuloberkante_mm As Double
+
+        Public Property Aufstaenderungswinkel_grad As Integer
+            Get
+                Return Me.Aufstaenderungswinkel
+            End Get
+            Set(value As Integer)
+                Me.Aufstaenderungswinkel = value
+            End Set
+        End Property
+
+        ''' <summary>Die Breite der Dachfläche in mm, über die die Grundträger laufen.</summary>
+        Public Function getBreiteGrundTraegerAbschnitt() As Decimal
+            Return Me.dachBreite_mm
+        End Function
+
+        ''' <summary>Die Tiefe der Dachfläche in mm, über die die Querträger laufen.</summary>
+        Public Function getLaengeQuertraegerAbschnitt() As Decimal
+            Return Me.dachTiefe_mm
+        End Function
+
+        ''' <summary>Setzt die Puffer zwischen den Modulen bei horizontaler und vertikaler Ausrichtung.</summary>
+        Public Sub SetManuellePufferZwischenUNDHoeheInMMAndArtDesDaches(p_Dachart As Galnelio.Typ.Dachart, p_Manuell As Boolean, p_PufferHorizontaleAusr As Double, p_PufferVertikaleAusr As Double, p_Links As Double, p_Rechts As Double, p_Oben As Double)
+            Me.ManuellePufferZwischenUndHoeheHorizontaleAusr = p_PufferHorizontaleAusr
+            Me.ManuellePufferZwischenUndHoeheVertikaleAusr = p_PufferVertikaleAusr
+        End Sub
+
+        Public Sub SetDefaultHorizModuloberkante_mm(p_Wert_mm As Double)
+            Me.DefaultHorizModuloberkante_mm = p_Wert_mm
+        End Sub
+
+#End Region
+
+#Region "Serialisieren"
+
+        ''' <summary>Liest ein Element der Dachdaten; False, wenn es keines der Dachdaten ist.</summary>
+        Protected Function LeseElemente(p_reader As XmlReader) As Boolean
+            Return Me.ReadXmlSelect(p_reader)
+        End Function
+
+        Protected Sub writeXMLvalue(p_writer As XmlWriter, p_Name As String, p_Wert As Object)
+            p_writer.WriteStartElement(p_Name)
+            If TypeOf p_Wert Is Boolean Then
+                p_writer.WriteString(XmlConvert.ToString(CBool(p_Wert)))
+            ElseIf TypeOf p_Wert Is Decimal Then
+                p_writer.WriteString(XmlConvert.ToString(CDec(p_Wert)))
+            ElseIf TypeOf p_Wert Is Double Then
+                p_writer.WriteString(XmlConvert.ToString(CDbl(p_Wert)))
+            ElseIf TypeOf p_Wert Is Integer Then
+                p_writer.WriteString(XmlConvert.ToString(CInt(p_Wert)))
+            ElseIf p_Wert IsNot Nothing Then
+                p_writer.WriteString(p_Wert.ToString())
+            End If
+            p_writer.WriteEndElement()
+        End Sub
+
+        Protected Overloads Sub writeXML(p_Objekt As Object, p_writer As XmlWriter)
+            CType(p_Objekt, System.Xml.Serialization.IXmlSerializable).WriteXml(p_writer)
+        End Sub
+
+        ''' <summary>Schreibt das Objekt in ein eigenes Element, mit seinem Typnamen im Attribut "Typ".</summary>
+        Protected Overloads Sub writeXML(p_Objekt As Object, p_writer As XmlWriter, p_Name As String, p_Typ As String)
+            p_writer.WriteStartElement(p_Name)
+            p_writer.WriteAttributeString("Typ", p_Typ)
+            Me.writeXML(p_Objekt, p_writer)
+            p_writer.WriteEndElement()
+        End Sub
+
+        ''' <summary>Schreibt die Einträge in ein Element p_Name, jeden mit dem XmlSerializer seines Typs.</summary>
+        Protected Sub writeXMLarrayOfClass(p_Liste As IEnumerable, p_writer As XmlWriter, p_Name As String)
+            p_writer.WriteStartElement(p_Name)
+            For Each eintrag As Object In p_Liste
+                Dim serializer As New System.Xml.Serialization.XmlSerializer(eintrag.GetType())
+                serializer.Serialize(p_writer, eintrag)
+            Next
+            p_writer.WriteEndElement()
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace
