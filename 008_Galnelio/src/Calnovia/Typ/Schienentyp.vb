@@ -620,7 +620,7 @@ Partial Public Class Schienentyp
 	''' </summary>
 	''' <param name="p_pvmodul">Modul für das der Verbinder gesucht werden soll</param>
 	''' <returns>Der Verbinder</returns>
-	Public Function getVerbinder(ByVal p_pvmodul As PVModul) As Unterkonstruktion
+	Public Function getVerbinder(ByVal p_pvmodul As Galnelio.Artikel.PVModul) As Unterkonstruktion
 		Dim schwarz As Boolean = ModPVscout.istPVModulSchwarz(p_pvmodul)
 		Dim artikelnummer As String = ""
 		' The profile constant picks the connector's article number from the matching
@@ -667,7 +667,7 @@ Partial Public Class Schienentyp
 	''' Gibt die Endkappe der Schiene zurück
 	''' </summary>
 	''' <param name="p_pvmodul">Der Typ des Moduls</param>
-	Public Function getEndkappe(ByVal p_pvmodul As PVModul) As Galnelio.Artikel.Artikel
+	Public Function getEndkappe(ByVal p_pvmodul As Galnelio.Artikel.PVModul) As Galnelio.Artikel.Artikel
 		Dim artikelnummer As String
 		' Only PROFI, SOLO and SOLOLIGHT get an end cap. All other profiles return Nothing without
 		' a database lookup.

@@ -23,7 +23,7 @@ Partial Public Class Calnovia
     ''' Clamps are added even when the system has no accessories.
     ''' </summary>
     Private Sub klemmenHinzufuegen(ByRef r_bill As BillOfMaterials,
-                                   ByVal p_PVModul As PVModul,
+                                   ByVal p_PVModul As Galnelio.Artikel.PVModul,
                                    ByVal p_anzahlEndKlemmen As Integer,
                                    ByVal p_anzahlMittelKlemmen As Integer, ByVal dz_id As Integer)
 

@@ -3,6 +3,10 @@ Public Class Fenrimex
     Inherits PVscout.Dachzeichnung.BaseGestellsystem
     Implements ICloneable
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.Fenrimex.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New()
     End Sub

@@ -81,6 +81,10 @@ Public Class IXRATEC
     End Property
 
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.IXRATEC.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New()
     End Sub

@@ -77,6 +77,10 @@ Public Class LANDANEX
         End Get
     End Property
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.LANDANEX.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
 
         MyBase.New(p_GestellsystemHersteller)

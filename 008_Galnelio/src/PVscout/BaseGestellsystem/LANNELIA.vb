@@ -57,6 +57,10 @@ Namespace PVscout.BaseGestellsystem
         End Property
 #End Region
 
+        Public Sub New()
+            Me.New(PVscout.Gestellsystem.Hersteller.LANNELIA.ToString())
+        End Sub
+
         Public Sub New(ByVal p_GestellsystemHersteller As String)
             MyBase.New(p_GestellsystemHersteller)
         End Sub

@@ -47,6 +47,10 @@ Namespace PVscout.BaseGestellsystem
         End Property
 
 
+        Public Sub New()
+            Me.New(PVscout.Gestellsystem.Hersteller.Lanvotra.ToString())
+        End Sub
+
         Public Sub New(ByVal p_GestellsystemHersteller As String)
 
             MyBase.New(p_GestellsystemHersteller)

@@ -52,6 +52,10 @@ Namespace PVscout.BaseGestellsystem
             End Get
         End Property
 
+        Public Sub New()
+            Me.New(PVscout.Gestellsystem.Hersteller.Minovio.ToString())
+        End Sub
+
         Public Sub New(p_GestellsystemHersteller As String)
             MyBase.New(p_GestellsystemHersteller)
         End Sub

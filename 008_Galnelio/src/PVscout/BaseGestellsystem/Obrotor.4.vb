@@ -50,10 +50,10 @@ Namespace PVscout.BaseGestellsystem
                 r_bill = New Galnelio.Stueckliste.BillOfMaterials()
             End If
 
-            Dim _PVModul As PVModul = Nothing
+            Dim _PVModul As Galnelio.Artikel.PVModul = Nothing
 
             ' Only a PVModul feature yields parts. Any other feature returns the bill unchanged.
-            If TypeOf r_DatenDachzeichnung.fw_ffl_features Is PVModul Then
+            If TypeOf r_DatenDachzeichnung.fw_ffl_features Is Galnelio.Artikel.PVModul Then
                 _PVModul = r_DatenDachzeichnung.fw_ffl_features
             Else
                 Return r_bill

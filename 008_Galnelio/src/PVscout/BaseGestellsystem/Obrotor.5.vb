@@ -24,7 +24,7 @@ Namespace PVscout.BaseGestellsystem
             Dim Dachart As Galnelio.Typ.Dachart
             Dim bIsOK As Boolean
             Dim j As Integer
-            Dim m As PVModul
+            Dim m As Galnelio.Artikel.PVModul
             Dim lAP As List(Of CalvetraBerechnung.DachbereichVerfeinert)
             Dim iAnzNP As Integer
             Dim fAbhebungProJ_kN, fAbhebung_kN, fBefest_kN As Double
@@ -113,7 +113,7 @@ Namespace PVscout.BaseGestellsystem
             Dim d As Galnelio.Interface.Statik.IDach
             Dim bIsOK As Boolean
             Dim j As Integer
-            Dim m As PVModul
+            Dim m As Galnelio.Artikel.PVModul
             Dim fLastfaktor As Double
             Dim s As Galnelio.Interface.Statik.IStandort
             Dim lAP As List(Of CalvetraBerechnung.DachbereichVerfeinert)

@@ -23,6 +23,10 @@ Namespace PVscout.BaseGestellsystem
             End Set
         End Property
 
+        Public Sub New()
+            Me.New(PVscout.Gestellsystem.Hersteller.Obrotor.ToString())
+        End Sub
+
         Public Sub New(ByVal p_GestellsystemHersteller As String)
             MyBase.New(p_GestellsystemHersteller)
         End Sub

@@ -25,9 +25,9 @@ Partial Public Class RallaTix
 #Region "Überladene Funktionen"
 
     Public Function getDacheindeckung() As Global.Calnovia.Typ.Befestigungsmittel
-        Dim klemme As Haken = Nothing
+        Dim klemme As Global.RALLATIX.Artikel.Haken = Nothing
 
-        If TypeOf (getGrundProfil()) Is Haken Then
+        If TypeOf (getGrundProfil()) Is Global.RALLATIX.Artikel.Haken Then
             klemme = getGrundProfil()
         End If
 
@@ -140,8 +140,8 @@ Partial Public Class RallaTix
             r_bill = New BillOfMaterials
         End If
 
-        Dim _modul As PVModul = Nothing
-        If TypeOf r_DatenDachzeichnung.PVModul Is PVModul Then
+        Dim _modul As Galnelio.Artikel.PVModul = Nothing
+        If TypeOf r_DatenDachzeichnung.PVModul Is Galnelio.Artikel.PVModul Then
             _modul = r_DatenDachzeichnung.PVModul
         Else
             ' Without a PVModul the bill comes back unchanged, and it may be the empty one just
@@ -169,7 +169,7 @@ Partial Public Class RallaTix
     ''' A missing end clamp skips only its own line and the middle clamps are still added. A missing
     ''' middle clamp ends the method after the end clamps.
     ''' </summary>
-    Private Sub klemmenHinzufuegen(ByRef r_bill As BillOfMaterials, p_PVModul As PVModul, p_anzahlEndKlemmen As Integer, p_anzahlMittelKlemmen As Integer, dachid As Integer)
+    Private Sub klemmenHinzufuegen(ByRef r_bill As BillOfMaterials, p_PVModul As Galnelio.Artikel.PVModul, p_anzahlEndKlemmen As Integer, p_anzahlMittelKlemmen As Integer, dachid As Integer)
         Dim endklemme As Klemme = Nothing
         Dim mittelklemme As Klemme = Nothing
         endklemme = Me.getEndKlemme(p_PVModul)
@@ -227,7 +227,7 @@ Partial Public Class RallaTix
         Return berechneListeIProfilZugesaegt(p_ListeSchienen, _grundSchiene, p_NurStangenWare)
 
     End Function
-    Public Function getListeQuerschienenZugesaegt_IProfil(p_ListeQuerschienen As List(Of Rail), p_PVModul As PVModul, p_Mittelschiene As Boolean, p_NurStangenWare As Boolean) As List(Of Galnelio.[Interface].Statik.IProfil)
+    Public Function getListeQuerschienenZugesaegt_IProfil(p_ListeQuerschienen As List(Of Rail), p_PVModul As Galnelio.Artikel.PVModul, p_Mittelschiene As Boolean, p_NurStangenWare As Boolean) As List(Of Galnelio.[Interface].Statik.IProfil)
 
         ' Cross rails are cut from the cross profile, while the other rail lists use the base
         ' profile.
@@ -238,7 +238,7 @@ Partial Public Class RallaTix
         Return berechneListeIProfilZugesaegt(p_ListeQuerschienen, _grundSchiene, p_NurStangenWare)
 
     End Function
-    Public Function getListeGrundSchienenZugesaegt_IProfil(p_ListeSchienen As List(Of Rail), p_PVModul As PVModul, p_NurStangenWare As Boolean) As List(Of Galnelio.[Interface].Statik.IProfil)
+    Public Function getListeGrundSchienenZugesaegt_IProfil(p_ListeSchienen As List(Of Rail), p_PVModul As Galnelio.Artikel.PVModul, p_NurStangenWare As Boolean) As List(Of Galnelio.[Interface].Statik.IProfil)
 
         Dim _grundSchiene As Schiene = getGrundProfil()
         fuelleVerfuegbareSchienen(_grundSchiene)
@@ -266,7 +266,7 @@ Partial Public Class RallaTix
     ''' Only single-layer and two-layer clamp systems supply clamps. An insertion system or no
     ''' system gives Nothing, so filtereModule then drops every module.
     ''' </summary>
-    Private Function getEndKlemme(ByVal p_PVModul As PVModul) As Klemme
+    Private Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Klemme
         If Me.m_IGestellsystem Is Nothing Then Return Nothing
         If TypeOf Me.m_IGestellsystem Is EinlagigesKlemmsystem Then
             Return CType(Me.m_IGestellsystem, EinlagigesKlemmsystem).getEndKlemme(p_PVModul)
@@ -279,14 +279,14 @@ Partial Public Class RallaTix
     ''' <summary>
     ''' A module is kept only when both a middle and an end clamp exist for it. Input order is kept.
     ''' </summary>
-    Public Function filtereModule(ByVal p_Module As List(Of PVModul)) As List(Of PVModul)
+    Public Function filtereModule(ByVal p_Module As List(Of Galnelio.Artikel.PVModul)) As List(Of Galnelio.Artikel.PVModul)
         ' für Mpmontage kommen nur module in frage, zu denen die entsprechenden
         ' Klemmen existieren, da kann man gleich alle auf nicht kompatiblen Modultyp
         ' sprich: Artikelname filtern
 
-        Dim _lstModule As New List(Of PVModul)
+        Dim _lstModule As New List(Of Galnelio.Artikel.PVModul)
 
-        For Each _pvMod As PVModul In p_Module
+        For Each _pvMod As Galnelio.Artikel.PVModul In p_Module
             If getMittelKlemme(_pvMod) Is Nothing Then Continue For
 
             If getEndKlemme(_pvMod) Is Nothing Then Continue For
@@ -301,7 +301,7 @@ Partial Public Class RallaTix
     ''' Must follow the same type dispatch as getEndKlemme, or filtereModule and klemmenHinzufuegen
     ''' disagree on which modules fit.
     ''' </summary>
-    Private Function getMittelKlemme(ByVal p_PVModul As PVModul) As Klemme
+    Private Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Klemme
         If Me.m_IGestellsystem Is Nothing Then Return Nothing
         If TypeOf Me.m_IGestellsystem Is EinlagigesKlemmsystem Then
             Return CType(Me.m_IGestellsystem, EinlagigesKlemmsystem).getMittelKlemme(p_PVModul)

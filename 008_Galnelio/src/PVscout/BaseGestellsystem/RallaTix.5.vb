@@ -17,7 +17,7 @@ Partial Public Class RallaTix
     ''' lower one counts only for framed modules without middle clamps. For example, 33, or 15 with
     ''' RAHMEN and no middle clamps, both give 340174.
     ''' </summary>
-    Private Function getInbusschraubeM8(p_PVModul As PVModul, p_AnzahlMittelklemmen As Integer) As Artikel
+    Private Function getInbusschraubeM8(p_PVModul As Galnelio.Artikel.PVModul, p_AnzahlMittelklemmen As Integer) As Artikel
 
         If p_PVModul Is Nothing Then
             Return Nothing
@@ -60,7 +60,7 @@ Partial Public Class RallaTix
     ''' This mirrors the vertical gap: one direction gets twice PVModulbreite and the other 10 mm.
     ''' PVModulbreite 35 gives 70 mm.
     ''' </summary>
-    Public Overrides Function getAbstandPVModuleHorizontal_mm(p_istHochkant As Boolean, p_PVModul As PVModul) As Single
+    Public Overrides Function getAbstandPVModuleHorizontal_mm(p_istHochkant As Boolean, p_PVModul As Galnelio.Artikel.PVModul) As Single
         ' Without RO coordinates both directions fall back to 12 mm.
         If Me.getROKoordinaten(p_PVModul) Is Nothing Then
             Return 12
@@ -82,7 +82,7 @@ Partial Public Class RallaTix
         Return 10
     End Function
 
-    Public Overrides Function getAbstandPVModuleVertikal_mm(p_istHochkant As Boolean, p_PVModul As PVModul) As Single
+    Public Overrides Function getAbstandPVModuleVertikal_mm(p_istHochkant As Boolean, p_PVModul As Galnelio.Artikel.PVModul) As Single
 
         If Me.getROKoordinaten(p_PVModul) Is Nothing Then
             Return 12

@@ -55,6 +55,10 @@ Public Class SelraRio
         End Get
     End Property
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.SelraRio.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New(p_GestellsystemHersteller)
 
@@ -150,7 +154,7 @@ Public Class SelraRio
     ''' <param name="p_Art"></param>
     ''' <param name="p_modul"></param>
     ''' <remarks></remarks>
-    Public Sub erzeugeIGestellsystem(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Sonneneinfallswinkel As Integer)
+    Public Sub erzeugeIGestellsystem(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Sonneneinfallswinkel As Integer)
         Dim gSys As IGestellsystem = Nothing
         Select Case p_Art
             ' Both branches build the same type, so every p_Art gives a Miralux3 east-west system.
@@ -250,11 +254,11 @@ Public Class SelraRio
             ' through the return value.
             r_bill = New Galnelio.Stueckliste.BillOfMaterials()
         End If
-        Dim modul As PVModul = Nothing
+        Dim modul As Galnelio.Artikel.PVModul = Nothing
 
         '327 Stückliste berechnen. Nullmeldung bei Fehler
-        If (TypeOf (r_DatenDachzeichnung.PVModul()) Is PVModul) Then
-            modul = CType(r_DatenDachzeichnung.PVModul, PVModul)
+        If (TypeOf (r_DatenDachzeichnung.PVModul()) Is Galnelio.Artikel.PVModul) Then
+            modul = CType(r_DatenDachzeichnung.PVModul, Galnelio.Artikel.PVModul)
 
             '3248 Das Gestellsystem schreibt in die Stückliste
             If m_IGestellsystem IsNot Nothing Then
@@ -293,11 +297,11 @@ Public Class SelraRio
         End Get
     End Property
 
-    Public Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As PVModul) As Single
+    Public Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
 
     End Function
 
-    Public Overrides Function getAbstandPVModuleVertikal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As PVModul) As Single
+    Public Overrides Function getAbstandPVModuleVertikal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
 
     End Function
 

@@ -72,6 +72,10 @@ Public Class Welvotia
     ''' The wrapped system stays unset until erzeugeIGestellsystem runs or GarlerenGestell is first
     ''' read.
     ''' </summary>
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.Welvotia.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New(p_GestellsystemHersteller)
     End Sub

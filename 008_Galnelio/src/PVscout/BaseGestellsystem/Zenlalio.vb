@@ -77,6 +77,10 @@ Namespace PVscout.BaseGestellsystem
             End Get
         End Property
 
+        Public Sub New()
+            Me.New(PVscout.Gestellsystem.Hersteller.Zenlalio.ToString())
+        End Sub
+
         Public Sub New(ByVal p_GestellsystemHersteller As String)
             MyBase.New(p_GestellsystemHersteller)
         End Sub

@@ -70,6 +70,10 @@ Public Class elmenia
         End Get
     End Property
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.elmenia.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New(p_GestellsystemHersteller)
     End Sub
@@ -129,7 +133,7 @@ Public Class elmenia
         End Get
     End Property
 
-    Public ReadOnly Property Dachhaken As Haken
+    Public ReadOnly Property Dachhaken As Global.elmenia.Artikel.Haken
         Get
             Return Me.IGestellSys.Befestigungsmittel
         End Get
@@ -215,7 +219,7 @@ Public Class elmenia
     ''' Horizontale Richtung
     ''' </summary>
     ''' <param name="p_istHochkant">Ist es ein Hochkantmodul</param>
-    Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As PVModul) As Single
+    Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
 
     End Function
 
@@ -225,7 +229,7 @@ Public Class elmenia
     ''' </summary>
     ''' <param name="p_istHochkant">Ist es ein Hochkantmodul</param>
     ''' <param name="p_PVModul">PV Modul</param>
-    Overrides Function getAbstandPVModuleVertikal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As PVModul) As Single
+    Overrides Function getAbstandPVModuleVertikal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
 
     End Function
     ''' <summary>
@@ -332,7 +336,7 @@ Public Class elmenia
     ''' <param name="p_Schienenlaenge_mm">mm</param>
     Overloads Sub erzeugeIGestellsystem(ByVal p_Art As Galnelio.Typ.Gestellsystem,
                                ByVal p_modul As Galnelio.Artikel.PVModul,
-                               ByVal p_Befestigungsmittel As Haken,
+                               ByVal p_Befestigungsmittel As Global.elmenia.Artikel.Haken,
                                ByVal p_Winddruck_kN_pro_m2 As Decimal,
                                ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal,
                                ByVal p_GelaendeKategorie As Galnelio.Standort.Typ.Gelaendekategorie,
@@ -474,10 +478,10 @@ Public Class elmenia
             r_bill = New Galnelio.Stueckliste.BillOfMaterials
         End If
 
-        Dim modul As PVModul = Nothing
+        Dim modul As Galnelio.Artikel.PVModul = Nothing
         ' Without a PVModul on the drawing, the bill is returned unchanged and no parts are added.
-        If TypeOf r_DatenDachzeichnung.PVModul Is PVModul Then
-            modul = DirectCast(r_DatenDachzeichnung.PVModul, PVModul)
+        If TypeOf r_DatenDachzeichnung.PVModul Is Galnelio.Artikel.PVModul Then
+            modul = DirectCast(r_DatenDachzeichnung.PVModul, Galnelio.Artikel.PVModul)
         Else
             Return r_bill
         End If

@@ -399,6 +399,10 @@ Public Class welvinex
     End Sub
 #End Region
 
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.welvinex.ToString())
+    End Sub
+
     Public Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New(p_GestellsystemHersteller)
     End Sub

@@ -5,8 +5,8 @@ Namespace PVscout.Gestellsystem
 Public Class StatischesModulfeldMelvaTo_OneFitsAll
     Inherits StatischesModulfeld
 
-    Private m_Schienen As List(Of Rail)
-    Private m_BefestigungsPunkte As List(Of RafterPoint)
+    Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
     Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
         ' Without rails there is nothing to extend or check.
@@ -26,17 +26,17 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         Return 1
     End Function
 
-    Public Overrides Sub schienenVerlaengern(p_Modul As PVModul, p_Richtung As Galnelio.Typ.Richtung)
-        Dim oberesMod As PVModul
+    Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Galnelio.Typ.Richtung)
+        Dim oberesMod As Galnelio.Dachzeichnung.Controls.PVModul
         Dim vert As Boolean
 
-        Dim listeRestModule As New List(Of PVModul)
-        Dim listeMaxModule As New List(Of PVModul)
+        Dim listeRestModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listeMaxModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, listeMaxModule, listeRestModule)
 
-        Dim neueModule As New List(Of PVModul)
-        For Each neueMod As PVModul In listeMaxModule
+        Dim neueModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        For Each neueMod As Galnelio.Dachzeichnung.Controls.PVModul In listeMaxModule
             ' The module is looked up by ID among this field's modules, and only those relevant to
             ' extension in this direction are kept.
             oberesMod = getModul(neueMod.ID)
@@ -46,7 +46,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
             End If
         Next
 
-        Dim modulfeld As ModulField = Nothing
+        Dim modulfeld As Galnelio.Dachzeichnung.Controls.ModulField = Nothing
         ' If the field lookup throws, modulfeld stays Nothing and the overhang correction runs
         ' without a field.
         If Not neueModule Is Nothing AndAlso neueModule.Count > 0 Then
@@ -63,11 +63,11 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
 
         ' The corrected modules are cleared of their error flag before the fastening points are
         ' recomputed.
-        For Each tmpMod As PVModul In neueModule
+        For Each tmpMod As Galnelio.Dachzeichnung.Controls.PVModul In neueModule
             tmpMod.HasError = False
         Next
 
-        Dim neueDk As New List(Of Dachkonstruktion)
+        Dim neueDk As New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
         ' Only roof construction elements of the same type and orientation as this field's are
         ' kept. Their extent must lie within the field bounds, widened by the element spacing,
@@ -128,7 +128,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         Else
             ' Without any roof construction there is nothing to fasten to, so every module is
             ' flagged.
-            For Each tmpMod As PVModul In PvModule
+            For Each tmpMod As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 tmpMod.HasError = True
             Next
         End If
@@ -146,35 +146,35 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         r_bedarfsListe.AnzahlBefestigungsmittel_St += anzahlBefestigungsmittel
     End Sub
 
-    Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As Generic.List(Of Rail), p_bfm As Generic.List(Of RafterPoint))
+    Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As Generic.List(Of Galnelio.Dachzeichnung.Controls.Rail), p_bfm As Generic.List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
         ' This appends without clearing, so existing rails and points are kept.
         Schienen.AddRange(p_schienen)
         BefestigungsPunkte.AddRange(p_bfm)
 
     End Sub
 
-    Public Overloads Property Schienen As List(Of Rail)
+    Public Overloads Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' Lists are created on first access, so callers never see Nothing unless they set it
             ' themselves.
             If m_Schienen Is Nothing Then
-                m_Schienen = New List(Of Rail)
+                m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return m_Schienen
         End Get
-        Set(value As List(Of Rail))
+        Set(value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Schienen = value
         End Set
     End Property
 
-    Public Overloads Property BefestigungsPunkte As List(Of RafterPoint)
+    Public Overloads Property BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         Get
             If m_BefestigungsPunkte Is Nothing Then
-                m_BefestigungsPunkte = New List(Of RafterPoint)
+                m_BefestigungsPunkte = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             End If
             Return m_BefestigungsPunkte
         End Get
-        Set(value As List(Of RafterPoint))
+        Set(value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             m_BefestigungsPunkte = value
         End Set
     End Property
@@ -189,7 +189,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
     ''' Raised seams with fastening on the covering use the metal roof's vertical elements, a rafter
     ''' roof its rafters, and anything else horizontal elements.
     ''' </summary>
-    Private ReadOnly Property DachKonstruktionen As List(Of Dachkonstruktion)
+    Private ReadOnly Property DachKonstruktionen As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
         Get
             If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                 Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
@@ -291,10 +291,10 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         End Get
     End Property
 
-    Public ReadOnly Property FehlerhafteModule As List(Of PVModul)
+    Public ReadOnly Property FehlerhafteModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Get
-            Dim fhModule As New List(Of PVModul)
-            For Each tmpMod As PVModul In PvModule
+            Dim fhModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            For Each tmpMod As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 If tmpMod.HasError Then
                     fhModule.Add(tmpMod)
                 End If
@@ -303,7 +303,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         End Get
     End Property
 
-    Private Sub New(p_Module As List(Of PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub New(p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
 
     End Sub
@@ -334,7 +334,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
 
     End Sub
 
-    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
         Dim toleranz As Double = 0.01
 
         ' A 1 % tolerance widens both gaps, e.g. 20 mm becomes 20.2 mm, so modules placed with
@@ -343,23 +343,23 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         p_AbstandVertikal_mm = p_AbstandVertikal_mm * (1 + toleranz)
 
         'Löschen alter Nachbarverbindungen
-        For Each imod As PVModul In p_ListeModule
+        For Each imod As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             ' Links are rebuilt from scratch, so stale neighbours from an earlier grouping cannot
             ' merge fields.
-            imod.LinkeNachbarn = New List(Of PVModul)
-            imod.RechteNachbarn = New List(Of PVModul)
-            imod.ObereNachbarn = New List(Of PVModul)
-            imod.UntereNachbarn = New List(Of PVModul)
+            imod.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            imod.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            imod.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            imod.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         Next
 
         'Neue nachbarverbindungen bestimmen
-        For Each im1 As PVModul In p_ListeModule
+        For Each im1 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             Dim im1links As Double = im1.PositionInMM.X
             Dim im1rechts As Double = im1.PositionInMM.X + im1.sizeInMM.Width
             Dim im1oben As Double = im1.PositionInMM.Y
             Dim im1unten As Double = im1.PositionInMM.Y + im1.sizeInMM.Height
-            For Each im2 As PVModul In p_ListeModule
+            For Each im2 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If im1 Is im2 Then
                     Continue For
                 End If
@@ -443,14 +443,14 @@ n3:
 
         'Alle neuen Modulfelder ermitteln
 
-        Dim modulListe As New List(Of PVModul)
+        Dim modulListe As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         modulListe.AddRange(p_ListeModule)
         ' This stays Nothing when the module list is empty, so callers must check for Nothing.
         Dim listeNeuerFelder As List(Of IModulFeld) = Nothing
         ' Each pass takes the connected group of the first remaining module, makes a field from it
         ' and removes those modules, until every module belongs to a field.
         While modulListe.Count > 0
-            Dim feldListe As List(Of PVModul) = New List(Of PVModul)
+            Dim feldListe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             feldListe = erzeugeZusammenhaengendesFeld(modulListe(0), feldListe)
             If listeNeuerFelder Is Nothing Then
                 listeNeuerFelder = New List(Of IModulFeld)
@@ -459,7 +459,7 @@ n3:
             ' elements and drawing data of r_dach.
             listeNeuerFelder.Add(New StatischesModulfeldMelvaTo_OneFitsAll(feldListe, r_dach.RoofElemente1, r_dach.DatenZeichnung))
 
-            For Each imod As PVModul In feldListe
+            For Each imod As Galnelio.Dachzeichnung.Controls.PVModul In feldListe
                 modulListe.Remove(imod)
             Next
         End While
@@ -467,11 +467,11 @@ n3:
 
     End Function
 
-    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
 
 
-        Dim quer_ListeModule As New List(Of PVModul)
-        Dim hoc_ListeModule As New List(Of PVModul)
+        Dim quer_ListeModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim hoc_ListeModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim listeNeuerFelder As List(Of IModulFeld)
 
         'Neue Felder der Picture Boxen erzeugen
@@ -479,7 +479,7 @@ n3:
         'erstellung aller Felder der Moule Hochkant
 
         ' alle Module in hochkant und quer sortieren
-        For Each imod As PVModul In p_ListeModule
+        For Each imod As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
 
             If imod.Hochkant Then
                 hoc_ListeModule.Add(imod)

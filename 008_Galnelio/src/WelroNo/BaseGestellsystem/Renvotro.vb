@@ -77,6 +77,10 @@ Public Class Renvotro
     ''' initialisiert das Gestellsystem
     ''' </summary>
     ''' <remarks></remarks>
+    Public Sub New()
+        Me.New(PVscout.Gestellsystem.Hersteller.Renvotro.ToString())
+    End Sub
+
     Sub New(ByVal p_GestellsystemHersteller As String)
         MyBase.New(p_GestellsystemHersteller)
     End Sub

@@ -174,8 +174,8 @@ Namespace PVscout.Gestellsystem.Calnovia
         ' Spezialisierungen der Prozedurern zum Holen und Setzen des Gestellsystems
         '--------------------------------------
 
-        Protected MustOverride Function getEndKlemme(ByVal p_PVModul As PVModul) As Klemme
-        Protected MustOverride Function getMittelKlemme(ByVal p_PVModul As PVModul) As Klemme
+        Protected MustOverride Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Klemme
+        Protected MustOverride Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Klemme
 
         'Methode, die prüft ob es Mittel und Endklemmen gibt, oder nur Mittelklemmen
         'In diesem Fall wird dann nur die Variable getKlemme verwendet
@@ -335,20 +335,20 @@ Namespace PVscout.Gestellsystem.Calnovia
             Dim Anzahl_Haken As Integer = dz.getAnzahlGesetzterHaken
 
             'Nur wenn es sich um einen Haken handelt, müssen die anderen Artikel berücksichtigt werden
-            If Not Befestigungsmittel Is Nothing AndAlso TypeOf Befestigungsmittel Is Haken Then
+            If Not Befestigungsmittel Is Nothing AndAlso TypeOf Befestigungsmittel Is Global.Calnovia.Artikel.Haken Then
 
                 ' With KlickTop on, only the KlickTop and Standard variants add a hook. Any other
                 ' variant, Rapid included, adds nothing in this branch.
                 If KlickTop Then 'Module als Klick-Top ausgeführt
                     Select Case (Befestigungsmittel.KlickTopVariante)
-                        Case Haken.Variante.KlickTop
+                        Case Global.Calnovia.Artikel.Haken.Variante.KlickTop
                             bill.Add(New BillOfMaterialsItem(-1, Anzahl_Haken, 1, Befestigungsmittel, dz.ID))
 
-                        Case Haken.Variante.Standard
+                        Case Global.Calnovia.Artikel.Haken.Variante.Standard
                             ' A Standard hook is swapped for its KlickTop article. If that article
                             ' is not found or has an empty first description, the Standard hook is
                             ' listed instead.
-                            Dim erweiterterHaken As Haken = getDatabaseHakenCalnovia(Befestigungsmittel.KlickTopArtikelnummer)
+                            Dim erweiterterHaken As Global.Calnovia.Artikel.Haken = getDatabaseHakenCalnovia(Befestigungsmittel.KlickTopArtikelnummer)
 
                             'Ist in der Datenbank noch keine KlickTop Variante eines Standardhakens vorhanden, dann wird zumindest der Standardhaken berechnet
                             If erweiterterHaken Is Nothing OrElse erweiterterHaken.getBeschreibung1() = "" Then
@@ -364,10 +364,10 @@ Namespace PVscout.Gestellsystem.Calnovia
                     ' hook. Every other variant adds the hook and, apart from the two half hooks,
                     ' two screw articles.
                     Select Case (Befestigungsmittel.KlickTopVariante)
-                        Case Haken.Variante.KlickTop
+                        Case Global.Calnovia.Artikel.Haken.Variante.KlickTop
                             'Hier nichts tun
 
-                        Case Haken.Variante.Rapid
+                        Case Global.Calnovia.Artikel.Haken.Variante.Rapid
                             bill.Add(New BillOfMaterialsItem(-1, Anzahl_Haken, 1, Befestigungsmittel, dz.ID))
 
                         Case Else
@@ -403,11 +403,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 
             ' Safety hooks are only added when the end clamp for this module uses the LAMINAT_ECO
             ' clamp system.
-            If getEndKlemme(CType(dz.PVModul, PVModul)) IsNot Nothing AndAlso Klemmsystem.Equals(getEndKlemme(CType(dz.PVModul, PVModul)).KlemmSystem, Klemmsystem.LAMINAT_ECO) Then
+            If getEndKlemme(CType(dz.PVModul, Galnelio.Artikel.PVModul)) IsNot Nothing AndAlso Klemmsystem.Equals(getEndKlemme(CType(dz.PVModul, Galnelio.Artikel.PVModul)).KlemmSystem, Klemmsystem.LAMINAT_ECO) Then
                 Dim anzahlSicherheitsHaken As Integer = calcAnzahlSicherheitsHaken(dz)
 
                 If anzahlSicherheitsHaken > 0 Then
-                    Dim modul As PVModul = CType(dz.PVModul, PVModul)
+                    Dim modul As Galnelio.Artikel.PVModul = CType(dz.PVModul, Galnelio.Artikel.PVModul)
 
                     ' Above 6.8 mm thickness "187525" is used. 6.8 mm exactly and below get
                     ' "187524".

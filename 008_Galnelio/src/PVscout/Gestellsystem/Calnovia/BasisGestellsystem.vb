@@ -26,28 +26,28 @@ Public MustInherit Class BasisGestellsystem
 
     Private Const c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M As Decimal = 0.33D
 
-    Private m_Befestigungsmittel As Haken
-    Private m_Modul As PVModul
+    Private m_Befestigungsmittel As Global.Calnovia.Artikel.Haken
+    Private m_Modul As Galnelio.Artikel.PVModul
     Private m_Winddruck_kN_pro_m2 As Decimal
     Private m_SchneelastAmBoden_kN_pro_m2 As Decimal
     Private m_Dachneigung_Grad As Decimal
     Private m_MitAufliegen As Boolean
 
 
-    Public Property Befestigungsmittel As Haken
+    Public Property Befestigungsmittel As Global.Calnovia.Artikel.Haken
         Get
             Return m_Befestigungsmittel
         End Get
-        Set(ByVal value As Haken)
+        Set(ByVal value As Global.Calnovia.Artikel.Haken)
             m_Befestigungsmittel = value
         End Set
     End Property
 
-    Public Overridable Property Modul As PVModul
+    Public Overridable Property Modul As Galnelio.Artikel.PVModul
         Get
             Return m_Modul
         End Get
-        Set(ByVal value As PVModul)
+        Set(ByVal value As Galnelio.Artikel.PVModul)
             m_Modul = value
         End Set
     End Property
@@ -110,11 +110,11 @@ Public MustInherit Class BasisGestellsystem
         End Get
     End Property
 
-    Public MustOverride ReadOnly Property HochkantmontageMoeglich(ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HochkantmontageMoeglich
+    Public MustOverride ReadOnly Property HochkantmontageMoeglich(ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HochkantmontageMoeglich
 
     Public MustOverride ReadOnly Property HorizontalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HorizontalAbstand_m
 
-    Public MustOverride ReadOnly Property QuermontageMoeglich(ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.QuermontageMoeglich
+    Public MustOverride ReadOnly Property QuermontageMoeglich(ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.QuermontageMoeglich
 
     Public MustOverride ReadOnly Property VertikalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.VertikalAbstand_m
 
@@ -139,8 +139,8 @@ Public MustInherit Class BasisGestellsystem
 
     Public MustOverride ReadOnly Property IModulfeld As IModulfeld Implements Galnelio.Interface.Gestellsystem.IGestellsystem.IModulfeld
 
-    Public Sub New(ByVal p_Befestigungsmittel As Haken, _
-                    ByVal p_Modul As PVModul, _
+    Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, _
+                    ByVal p_Modul As Galnelio.Artikel.PVModul, _
                     ByVal p_Winddruck_kN_pro_m2 As Decimal, _
                     ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, _
                     ByVal p_Dachneigung_Grad As Decimal, _
@@ -167,22 +167,22 @@ Public MustInherit Class BasisGestellsystem
                 ' Type.GetType needs the assembly-qualified name that WriteXml stores in the Typ
                 ' attribute.
                 Dim l_Typ As Type = Type.GetType(l_strTypVorhanden)
-                If l_Typ Is Nothing OrElse Not GetType(Haken).IsAssignableFrom(l_Typ) Then
+                If l_Typ Is Nothing OrElse Not GetType(Global.Calnovia.Artikel.Haken).IsAssignableFrom(l_Typ) Then
                     Trace.TraceError("Unbekannter Typ fuer Befestigungsmittel: " & l_strTypVorhanden & ".")
                     ' An unknown type, or one that is not a Haken, has its whole element skipped.
                     ' True is returned because the element was consumed.
                     p_reader.Skip()
                     Return True
                 End If
-                Dim l_Befestigungsmittel As Haken = CType(l_Typ.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Haken)
+                Dim l_Befestigungsmittel As Global.Calnovia.Artikel.Haken = CType(l_Typ.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Global.Calnovia.Artikel.Haken)
                 Me.Befestigungsmittel = l_Befestigungsmittel
                 Me.Befestigungsmittel.ReadXml(p_reader)
 
             Case c_XML_ELEMENT_MODUL
                 ' The Typ attribute is ignored here and a plain PVModul is always created. Setting
                 ' m_Modul directly does not run an override of the Modul setter.
-                Dim l_ModulTyp As Type = GetType(PVModul)
-                Dim l_Modul As PVModul = CType(l_ModulTyp.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), PVModul)
+                Dim l_ModulTyp As Type = GetType(Galnelio.Artikel.PVModul)
+                Dim l_Modul As Galnelio.Artikel.PVModul = CType(l_ModulTyp.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Galnelio.Artikel.PVModul)
                 m_Modul = l_Modul
                 m_Modul.ReadXml(p_reader)
 

@@ -200,7 +200,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             'dazu diese konz:
             'in einer map mit key die anbindungsstelle und value die strecken alle relevanten punkte suchen
             'und dann die einzelnen stellen verbinden.
-            Dim Vertrieblung_Strecken As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim Vertrieblung_Strecken As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
             'erlaubte abweichung
             Dim genauigkeit As Double = 10
@@ -217,16 +217,16 @@ Namespace PVscout.Gestellsystem.Calnovia
                     obereYBalken = findeKey(New List(Of Double)(Vertrieblung_Strecken.Keys), modulReihe.Y_Oben_mm - schienenbreite_m - InterModulAbstand_m, genauigkeit)
                     untereYBalken = modulReihe.Y_Unten_mm + InterModulAbstand_m - schienenbreite_m
                     If Not Vertrieblung_Strecken.ContainsKey(obereYBalken) Then
-                        Vertrieblung_Strecken.Add(obereYBalken, New List(Of Strecke))
+                        Vertrieblung_Strecken.Add(obereYBalken, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
                     If Not Vertrieblung_Strecken.ContainsKey(untereYBalken) Then
-                        Vertrieblung_Strecken.Add(untereYBalken, New List(Of Strecke))
+                        Vertrieblung_Strecken.Add(untereYBalken, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
                     streckenLaenge = Gestellsystem.Berechnungen(modulReihe.AnzahlElemente)
                     streckenStart = modulReihe.X_Links_mm
                     streckenLaenge = modulReihe.X_Rechts_mm - modulReihe.X_Links_mm
-                    Vertrieblung_Strecken(obereYBalken).Add(New Strecke(streckenStart, modulReihe.X_Links_mm + streckenLaenge))
-                    Vertrieblung_Strecken(untereYBalken).Add(New Strecke(streckenStart, modulReihe.X_Links_mm + streckenLaenge))
+                    Vertrieblung_Strecken(obereYBalken).Add(New Galnelio.Dachzeichnung.Strecke(streckenStart, modulReihe.X_Links_mm + streckenLaenge))
+                    Vertrieblung_Strecken(untereYBalken).Add(New Galnelio.Dachzeichnung.Strecke(streckenStart, modulReihe.X_Links_mm + streckenLaenge))
                     i_reihen += 1
                     Console.WriteLine(i_reihen)
                 Next
@@ -235,7 +235,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             For Each kvpair In Vertrieblung_Strecken
                 ' All segments collected at one key go to Strecke.bildeStrecken together. Each
                 ' returned section becomes its own rail.
-                Dim strecken = Strecke.bildeStrecken(kvpair.Value)
+                Dim strecken = Galnelio.Dachzeichnung.Strecke.bildeStrecken(kvpair.Value)
                 For Each abschnitt In strecken
                     ' Dividing by 10 turns the millimetre positions and lengths into centimetres
                     ' for the rail control. The height converts metres to centimetres, so 0.04 m
@@ -468,7 +468,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             'dazu diese konz:
             'in einer map mit key die anbindungsstelle und value die strecken alle relevanten punkte suchen
             'und dann die einzelnen stellen verbinden.
-            Dim Vertrieblung_Strecken As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim Vertrieblung_Strecken As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
             Dim unterXBalkennummer As Double
             Dim obereXBalkennummer As Double
@@ -486,20 +486,20 @@ Namespace PVscout.Gestellsystem.Calnovia
                     obereXBalkennummer = modulSpalte.X_Rechts_mm - schienenbreite_m
 
                     If Not Vertrieblung_Strecken.ContainsKey(unterXBalkennummer) Then
-                        Vertrieblung_Strecken.Add(unterXBalkennummer, New List(Of Strecke))
+                        Vertrieblung_Strecken.Add(unterXBalkennummer, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
                     If Not Vertrieblung_Strecken.ContainsKey(obereXBalkennummer) Then
-                        Vertrieblung_Strecken.Add(obereXBalkennummer, New List(Of Strecke))
+                        Vertrieblung_Strecken.Add(obereXBalkennummer, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
-                    Vertrieblung_Strecken(unterXBalkennummer).Add(New Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
-                    Vertrieblung_Strecken(obereXBalkennummer).Add(New Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
+                    Vertrieblung_Strecken(unterXBalkennummer).Add(New Galnelio.Dachzeichnung.Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
+                    Vertrieblung_Strecken(obereXBalkennummer).Add(New Galnelio.Dachzeichnung.Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
                 Next
 
             Next
 
             'jetzt für jede X position die strecken zusammenfassen
             For Each kvpair In Vertrieblung_Strecken
-                Dim strecken = Strecke.bildeStrecken(kvpair.Value)
+                Dim strecken = Galnelio.Dachzeichnung.Strecke.bildeStrecken(kvpair.Value)
                 For Each abschnitt In strecken
                     ' These rails run vertically: the key is the X position, and each section
                     ' supplies Y start and length, both converted from mm to cm.

@@ -28,15 +28,15 @@ Public Class StatischesModulfeldFixZ
     ''' oder
     ''' b.) Liste aller Module auf einer Fläche
     ''' </param>
-    Public Overloads Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), _
+    Public Overloads Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                                                                   ByVal p_HochkantAbstandHorizontal_mm As Double, _
                                                                   ByVal p_HochkantAbstandVertikal_mm As Double, _
                                                                   ByVal p_QuerAbstandHorizontal_mm As Double, _
                                                                   ByVal p_QuerAbstandVertikal_mm As Double, _
                                                                   ByRef r_Dach As UserRoofComplete, _
                                                                   ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
-        Dim listeModule As New List(Of PVModul)
-        Dim listeModuleHochkant As New List(Of PVModul)
+        Dim listeModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listeModuleHochkant As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         ' Portrait and landscape modules are split here, so they never end up in the same field.
         ' Each group is matched with its own horizontal spacing.
@@ -76,7 +76,7 @@ Public Class StatischesModulfeldFixZ
     ''' oder
     ''' b.) Liste aller Module auf einer Fläche
     ''' </param>
-    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), _
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                                                                   ByVal p_AbstandHorizontal_mm As Double, _
                                                                   ByVal p_AbstandVertikal_mm As Double, _
                                                                   ByRef r_dach As UserRoofComplete, _
@@ -90,10 +90,10 @@ Public Class StatischesModulfeldFixZ
         For Each modul In p_ListeModule
             ' Neighbour lists are recreated for every module of this call before pairing, so
             ' repeated runs do not keep stale neighbours.
-            modul.LinkeNachbarn = New List(Of PVModul)
-            modul.RechteNachbarn = New List(Of PVModul)
-            modul.ObereNachbarn = New List(Of PVModul)
-            modul.UntereNachbarn = New List(Of PVModul)
+            modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Next
 
         For Each modul In p_ListeModule
@@ -180,7 +180,7 @@ naechsteSeite3:
         Next
 
         'aus den Nachbarn die zusammenhängenden Modulfelder bilden
-        Dim listModuleToProcess As New List(Of PVModul)
+        Dim listModuleToProcess As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         ' The work list is a copy, so removing finished modules leaves the caller's collection
         ' untouched.
         listModuleToProcess.AddRange(p_ListeModule)
@@ -188,7 +188,7 @@ naechsteSeite3:
         ' for an empty list.
         Dim l_Modulfelder As List(Of IModulFeld) = Nothing
         While listModuleToProcess.Count > 0
-            Dim liste As New List(Of PVModul)
+            Dim liste As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' Each pass starts a field from the first module still open. Every module placed in
             ' that field is then removed from the work list.
             liste = erzeugeZusammenhaengendesFeld(listModuleToProcess(0), liste)
@@ -207,7 +207,7 @@ naechsteSeite3:
     ''' <summary>
     ''' Private, so fields of this type are only created by the grouping function.
     ''' </summary>
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung, ByVal p_EinrueckungMontageschieneProzent As Double)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung, ByVal p_EinrueckungMontageschieneProzent As Double)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         EinrueckungMontageschieneProzent = p_EinrueckungMontageschieneProzent
     End Sub
@@ -360,9 +360,9 @@ naechsteSeite3:
         End Get
     End Property
 
-    Public ReadOnly Property FehlerhafteModule() As List(Of PVModul)
+    Public ReadOnly Property FehlerhafteModule() As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Get
-            Dim liste As New List(Of PVModul)
+            Dim liste As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             For Each modul In PvModule
                 If modul.HasError Then
                     liste.Add(modul)
@@ -409,14 +409,14 @@ naechsteSeite3:
 
 #Region "Verlangern"
 
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Richtung)
-        Dim listeNeuerModule As New List(Of PVModul)
-        Dim listeMitModulenGleicherKante As New List(Of PVModul)
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Richtung)
+        Dim listeNeuerModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listeMitModulenGleicherKante As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, listeMitModulenGleicherKante, listeNeuerModule)
 
-        Dim listeModuleZumVerlaengern As New List(Of PVModul)
+        Dim listeModuleZumVerlaengern As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         For Each modulGleicherKante In listeMitModulenGleicherKante
-            Dim modul As PVModul = getModul(modulGleicherKante.ID)
+            Dim modul As Galnelio.Dachzeichnung.Controls.PVModul = getModul(modulGleicherKante.ID)
             If istModulRelevantZumVerlaengern(modul, p_Richtung) Then
                 listeModuleZumVerlaengern.Add(modul)
             End If

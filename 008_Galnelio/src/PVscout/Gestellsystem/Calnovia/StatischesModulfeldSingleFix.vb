@@ -259,7 +259,7 @@ Public Class StatischesModulfeldSingleFix
             If ergebnisListeModulFelder Is Nothing Then ergebnisListeModulFelder = New List(Of IModulFeld)
             ergebnisListeModulFelder.Add(New StatischesModulfeldSingleFix(zusammenhaengendeFelder, r_dach.RoofElemente1, CType(r_dach.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)))
             'Bereits behandelte Module aus Liste aller Module entfernen, damit sie nicht doppelt verarbeitet werden
-            For Each pvMod As PVModul In zusammenhaengendeFelder
+            For Each pvMod As Galnelio.Dachzeichnung.Controls.PVModul In zusammenhaengendeFelder
                 listeAlleModule_Copy.Remove(pvMod)
             Next
         End While
@@ -274,7 +274,7 @@ Public Class StatischesModulfeldSingleFix
     Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
         Dim listeQuerModule As List(Of Controls.PVModul) = New List(Of Controls.PVModul)
         Dim listeHochkantModule As List(Of Controls.PVModul) = New List(Of Controls.PVModul)
-        For Each pvModul As PVModul In p_ListeModule
+        For Each pvModul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             If pvModul.Hochkant Then
                 listeHochkantModule.Add(pvModul)
             Else

@@ -13,7 +13,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         ''' <summary>
         ''' This is private, so fields are only created by the grouping functions below.
         ''' </summary>
-        Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
 
@@ -83,7 +83,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         Public ReadOnly Property AnzahlModuleInRandbereich() As Integer
             Get
                 Dim anz As Integer = 0
-                For Each module1 As PVModul In Me.PvModule
+                For Each module1 As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
                     ' Every module whose HasError is set is counted, whatever set the flag.
                     If Not module1.HasError Then Continue For
 
@@ -142,7 +142,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             Throw New NotSupportedException()
         End Function
 
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Richtung)
             Throw New NotSupportedException()
         End Sub
 
@@ -197,7 +197,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         End Sub
 
         Private Shared Overloads Function erzeugeZusammenGefassteModulFelder( _
-            ByVal p_ListeModule As ICollection(Of PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, _
+            ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, _
             ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
 
             ' The gaps are widened by 1% so that modules placed exactly at the spacing still count
@@ -207,20 +207,20 @@ Namespace PVscout.Gestellsystem.Calnovia
             p_AbstandVertikal_mm *= 1 + faktor
             'Schritt 1: Erzeugung der Nachbarn
             'Für jedes Modul wird ermittelt, welche Module links, rechts, oben und unten liegen
-            For Each m As PVModul In p_ListeModule
+            For Each m As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 ' The lists of every module in the group are reset in a separate loop before any
                 ' pairing starts. Pairing also writes into the other module's lists, so resetting
                 ' inside the pairing loop would wipe links already added from earlier modules.
-                m.LinkeNachbarn = New List(Of PVModul)
-                m.RechteNachbarn = New List(Of PVModul)
-                m.ObereNachbarn = New List(Of PVModul)
-                m.UntereNachbarn = New List(Of PVModul)
+                m.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                m.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                m.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                m.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Next
             Dim leftModule As Double
             Dim topModule As Double
             Dim heightModule As Double
             Dim widthModule As Double
-            For Each m As PVModul In p_ListeModule
+            For Each m As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
 
                 leftModule = m.PositionInMM.X
                 ' Despite their names, widthModule and heightModule hold the right and bottom
@@ -235,9 +235,9 @@ Namespace PVscout.Gestellsystem.Calnovia
                 Dim l_currentWidthModul As Double
                 Dim l_currentHeightModul As Double
 
-                Dim l_currentNachbar As PVModul
+                Dim l_currentNachbar As Galnelio.Dachzeichnung.Controls.PVModul
 
-                For Each p_m As PVModul In p_ListeModule
+                For Each p_m As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
 
                     If m Is p_m Then Continue For
 
@@ -320,21 +320,21 @@ Namespace PVscout.Gestellsystem.Calnovia
             Next
 
             'Schritt2 : Modulfeld mit Nachbarn zusammenfassen
-            Dim temp_Module As New List(Of PVModul)
+            Dim temp_Module As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             temp_Module.AddRange(p_ListeModule)
             ' This stays Nothing when the input is empty.
             Dim erzeugteModulFelder As List(Of IModulFeld) = Nothing
             ' Each pass builds the connected field of the first remaining module and removes its
             ' members, so no module is placed in two fields.
             While temp_Module.Count > 0
-                Dim module1 As PVModul = temp_Module(0)
-                Dim modulfeld As New List(Of PVModul)
+                Dim module1 As Galnelio.Dachzeichnung.Controls.PVModul = temp_Module(0)
+                Dim modulfeld As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 modulfeld = StatischesModulfeld.erzeugeZusammenhaengendesFeld(module1, modulfeld)
                 If erzeugteModulFelder Is Nothing Then erzeugteModulFelder = New List(Of IModulFeld)
                 erzeugteModulFelder.Add(New StatischesModulfeldAluGrid(modulfeld, r_dach.RoofElemente1, r_dach.DatenZeichnung))
 
 
-                For Each m As PVModul In modulfeld
+                For Each m As Galnelio.Dachzeichnung.Controls.PVModul In modulfeld
                     temp_Module.Remove(m)
                 Next
 
@@ -343,14 +343,14 @@ Namespace PVscout.Gestellsystem.Calnovia
             Return erzeugteModulFelder
         End Function
 
-        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, _
+        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, _
                                                                      p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, _
                                                                      ByRef r_Dach As UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
             ' Portrait and landscape modules are grouped separately, each with its own spacing, so
             ' the two never end up in the same field even when they lie side by side.
-            Dim listeHochkantModule As New List(Of PVModul)
-            Dim listeQuerModule As New List(Of PVModul)
-            For Each module1 As PVModul In p_ListeModule
+            Dim listeHochkantModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim listeQuerModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            For Each module1 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If module1.Hochkant = True Then : listeHochkantModule.Add(module1)
                 Else : listeQuerModule.Add(module1)
                 End If

@@ -45,12 +45,12 @@ Public MustInherit Class BasisGestellRallaTix
     End Property
 
     '''<summary>Verwendete Module</summary>
-    Private m_Modul As PVModul
-    Public Property Modul() As PVModul
+    Private m_Modul As Galnelio.Artikel.PVModul
+    Public Property Modul() As Galnelio.Artikel.PVModul
         Get
             Return Me.m_Modul
         End Get
-        Set(ByVal value As PVModul)
+        Set(ByVal value As Galnelio.Artikel.PVModul)
             Me.m_Modul = value
         End Set
     End Property
@@ -120,8 +120,8 @@ Public MustInherit Class BasisGestellRallaTix
     Public MustOverride ReadOnly Property VertikalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal Implements IGestellsystem.VertikalAbstand_m
     Public MustOverride ReadOnly Property MaximaleFelddimension_m() As SizeF Implements IGestellsystem.MaximaleFelddimension_m
     Public MustOverride ReadOnly Property MinimaleFelddimension_m() As SizeF Implements IGestellsystem.MinimaleFelddimension_m
-    Public MustOverride Function getEndKlemme(ByVal p_PVModul As PVModul) As Global.RALLATIX.Artikel.Klemme
-    Public MustOverride Function getMittelKlemme(ByVal p_PVModul As PVModul) As Global.RALLATIX.Artikel.Klemme
+    Public MustOverride Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.RALLATIX.Artikel.Klemme
+    Public MustOverride Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.RALLATIX.Artikel.Klemme
     Public MustOverride Function gibtEsMittelUndEndKlemmen() As Boolean
     Public MustOverride ReadOnly Property IModulfeld() As Galnelio.Interface.Gestellsystem.IModulfeld Implements IGestellsystem.IModulfeld
     Public MustOverride Function Copy() As Object Implements IGestellsystem.Copy
@@ -278,7 +278,7 @@ Public MustInherit Class BasisGestellRallaTix
     ''' <summary>
     ''' All values are stored unchecked. Nothing is accepted for both fastener and module.
     ''' </summary>
-    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As PVModul, _
+    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, _
                    ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, _
                    ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, _
                    ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean)
@@ -695,13 +695,13 @@ Public MustInherit Class BasisGestellRallaTix
                 Me.Befestigungsmittel.ReadXml(p_reader)
             Case BasisGestellRallaTix.c_XML_ELEMENT_MODUL
                 '########Holen des Types des Modules ########
-                Dim l_Type As Type = GetType(PVModul)
+                Dim l_Type As Type = GetType(Galnelio.Artikel.PVModul)
 
                 '########Erzeugen eines Objektes (PVModul) anhand des vorher ermittelten Types########
-                Dim l_Modul As PVModul
+                Dim l_Modul As Galnelio.Artikel.PVModul
                 ' The module is always created as PVModul. The Typ attribute written for it is not
                 ' read.
-                l_Modul = CType(l_Type.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), PVModul)
+                l_Modul = CType(l_Type.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Galnelio.Artikel.PVModul)
 
                 Me.Modul = l_Modul
 
@@ -807,7 +807,7 @@ Public MustInherit Class BasisGestellRallaTix
                         ' ist ok
                     Else
                         If p_BasisGestell1.Modul Is Nothing OrElse p_BasisGestell2.Modul Is Nothing OrElse _
-                            Not CType(p_BasisGestell1.Modul, PVModul).Equals(CType(p_BasisGestell2.Modul, PVModul)) Then
+                            Not CType(p_BasisGestell1.Modul, Galnelio.Artikel.PVModul).Equals(CType(p_BasisGestell2.Modul, Galnelio.Artikel.PVModul)) Then
                             Return False
                         End If
                     End If

@@ -364,14 +364,14 @@ Public Class EinlegeSystem
     ''' No end clamp article is returned; top clamps enter the bill of materials in getStueckliste
     ''' through getDeckKlemmeDeckSchiene.
     ''' </summary>
-    Public Overrides Function getEndKlemme(ByVal p_PVModul As PVModul) As Global.RALLATIX.Artikel.Klemme
+    Public Overrides Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.RALLATIX.Artikel.Klemme
         Return Nothing
     End Function
 
     ''' <summary>
     ''' No middle clamp article is returned; top clamps are counted in getStueckliste instead.
     ''' </summary>
-    Public Overrides Function getMittelKlemme(ByVal p_PVModul As PVModul) As Global.RALLATIX.Artikel.Klemme
+    Public Overrides Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.RALLATIX.Artikel.Klemme
         Return Nothing
     End Function
 
@@ -745,7 +745,7 @@ Public Class EinlegeSystem
     End Function
 #Region "Konstruktoren"
 
-    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean)
+    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean)
         MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_HammerkopfSchraubeZwischenBFMundSchiene)
     End Sub
 

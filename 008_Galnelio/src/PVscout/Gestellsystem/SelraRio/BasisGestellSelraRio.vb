@@ -52,12 +52,12 @@ Namespace PVscout.Gestellsystem.SelraRio
         Private Const c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M As Decimal = 0.33D
 
 
-        Private m_Modul As PVModul
-        Public Overridable Property Modul() As PVModul
+        Private m_Modul As Galnelio.Artikel.PVModul
+        Public Overridable Property Modul() As Galnelio.Artikel.PVModul
             Get
                 Return Me.m_Modul
             End Get
-            Set(ByVal value As PVModul)
+            Set(ByVal value As Galnelio.Artikel.PVModul)
                 Me.m_Modul = value
             End Set
         End Property
@@ -98,7 +98,7 @@ Namespace PVscout.Gestellsystem.SelraRio
             End Set
         End Property
 
-        Public Sub New(ByVal p_Modul As PVModul, _
+        Public Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, _
                        ByVal p_Winddruck_kN_pro_m2 As Decimal, _
                        ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, _
                        ByVal p_Dachneigung_Grad As Decimal)
@@ -428,7 +428,7 @@ Namespace PVscout.Gestellsystem.SelraRio
                     ' The Typ attribute written by WriteXml is not used here; a PVModul is always
                     ' created. A module read from XML does not go through the check the
                     ' constructor applies.
-                    Dim l_Modul As New PVModul
+                    Dim l_Modul As New Galnelio.Artikel.PVModul
                     l_Modul.ReadXml(p_reader)
                     Me.Modul = l_Modul
 

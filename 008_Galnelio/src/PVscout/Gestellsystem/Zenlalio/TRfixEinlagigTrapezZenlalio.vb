@@ -43,12 +43,12 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 m_Schienentyp = value
             End Set
         End Property
-        Private m_Dachkonstruktion As Dachkonstruktion
-        Public Property Dachkonstruktion() As Dachkonstruktion
+        Private m_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
+        Public Property Dachkonstruktion() As Galnelio.Typ.Dachkonstruktion
             Get
                 Return m_Dachkonstruktion
             End Get
-            Set(value As Dachkonstruktion)
+            Set(value As Galnelio.Typ.Dachkonstruktion)
                 m_Dachkonstruktion = value
             End Set
         End Property
@@ -83,7 +83,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
 #End Region
 
 #Region "Properties"
-        Default Public Overrides ReadOnly Property HochkantmontageMoeglich(p_Dachkonstruktion As Dachkonstruktion) As Boolean
+        Default Public Overrides ReadOnly Property HochkantmontageMoeglich(p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean
             Get
                 ' Portrait mounting is allowed for every roof construction.
                 Dim l_ret As Boolean = True
@@ -117,7 +117,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 Return New SizeF(0.0F, 0.0F)
             End Get
         End Property
-        Public Overrides ReadOnly Property QuermontageMoeglich(p_Dachkonstruktion As Dachkonstruktion) As Boolean
+        Public Overrides ReadOnly Property QuermontageMoeglich(p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean
             Get
                 ' Cross mounting is never offered, whatever the roof construction.
                 Return False

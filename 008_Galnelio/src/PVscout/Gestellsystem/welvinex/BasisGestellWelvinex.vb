@@ -42,7 +42,7 @@ Namespace PVscout.Gestellsystem.welvinex
 #Region "Klassenvariablen"
 
         Private m_Befestigungsmittel As Global.welvinex.Artikel.Haken   ' Dieses Befestigungsmittel wird für das Gestellsystem verwendet.
-        Private m_Modul As PVModul              ' Dieses Modul wird mit dem Gestellsystem montiert.
+        Private m_Modul As Galnelio.Artikel.PVModul              ' Dieses Modul wird mit dem Gestellsystem montiert.
 
         Private m_Winddruck_kN_pro_m2 As Decimal
         Private m_SchneelastAmBoden_kN_pro_m2 As Decimal
@@ -63,11 +63,11 @@ Namespace PVscout.Gestellsystem.welvinex
             End Set
         End Property
 
-        Overloads Property Modul As PVModul
+        Overloads Property Modul As Galnelio.Artikel.PVModul
             Get
                 Return m_Modul
             End Get
-            Set(value As PVModul)
+            Set(value As Galnelio.Artikel.PVModul)
                 m_Modul = value
             End Set
         End Property
@@ -170,7 +170,7 @@ Namespace PVscout.Gestellsystem.welvinex
 #End Region 'Eigenschaften
 
 #Region "Konstruktoren"
-        Sub New(p_Befestigungsmittel As Global.welvinex.Artikel.Haken, p_Modul As PVModul, p_Winddruck_kN_pro_m2 As Decimal,
+        Sub New(p_Befestigungsmittel As Global.welvinex.Artikel.Haken, p_Modul As Galnelio.Artikel.PVModul, p_Winddruck_kN_pro_m2 As Decimal,
                 p_SchneelastAmBoden_kN_pro_m2 As Decimal, p_Dachneigung_Grad As Decimal,
                 p_BefestigungsArt As Global.welvinex.Typ.Befestigungsart, p_SchienenTyp As Global.welvinex.Typ.Schienentyp)
             ' References are stored without validation. Null is allowed, since every use checks
@@ -462,7 +462,7 @@ Namespace PVscout.Gestellsystem.welvinex
         ''' Die richtige Klemme für minimale Modulhoehe rausfinden
         ''' </summary>
         ''' <returns></returns>
-        Public Function getEndKlemme(p_PVModul As PVModul) As Global.welvinex.Artikel.Klemme
+        Public Function getEndKlemme(p_PVModul As Galnelio.Artikel.PVModul) As Global.welvinex.Artikel.Klemme
             If p_PVModul Is Nothing Then Return Nothing
             ' The first matching clamp in database order wins. An empty clamp list gives Nothing.
             For Each k As Global.welvinex.Artikel.Klemme In ModDatenbankWelvinex.getDatabaseKlemmenWelvinex()
@@ -483,7 +483,7 @@ Namespace PVscout.Gestellsystem.welvinex
         ''' </summary>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Function getMittelKlemme(p_PVModul As PVModul) As Global.welvinex.Artikel.Klemme
+        Public Function getMittelKlemme(p_PVModul As Galnelio.Artikel.PVModul) As Global.welvinex.Artikel.Klemme
             If p_PVModul Is Nothing Then Return Nothing
             For Each k As Global.welvinex.Artikel.Klemme In ModDatenbankWelvinex.getDatabaseKlemmenWelvinex()
                 If p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
@@ -570,11 +570,11 @@ Namespace PVscout.Gestellsystem.welvinex
                 Case BasisGestellWelvinex.c_XML_ELEMENT_NEIGUNG_GRAD
                     Me.Dachneigung_Grad = XmlConvert.ToDecimal(p_reader.ReadElementString().Replace(",", "."))
                 Case BasisGestellWelvinex.c_XML_ELEMENT_MODUL
-                    Dim modulElement As PVModul
-                    Dim modulType As Type = GetType(PVModul)
+                    Dim modulElement As Galnelio.Artikel.PVModul
+                    Dim modulType As Type = GetType(Galnelio.Artikel.PVModul)
                     ' A plain PVModul is always created; the type attribute written for the module
                     ' is not read here.
-                    modulElement = CType(modulType.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), PVModul)
+                    modulElement = CType(modulType.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Galnelio.Artikel.PVModul)
                     Me.Modul = modulElement
                     Me.Modul.ReadXml(p_reader)
                 Case BasisGestellWelvinex.c_XML_ELEMENT_SCHIENENTYP

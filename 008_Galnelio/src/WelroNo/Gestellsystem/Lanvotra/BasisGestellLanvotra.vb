@@ -39,7 +39,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
         ' ##############################################################################################################################################################################################
         ' ## Felder
         Private m_Befestigungsmittel As Galnelio.Artikel.Haken
-        Private m_Modul As PVModul
+        Private m_Modul As Galnelio.Artikel.PVModul
         Private m_Winddruck_kN_pro_m2 As Decimal
         Private m_SchneelastAmBoden_kN_pro_m2 As Decimal
         Private m_Dachneigung_Grad As Decimal
@@ -60,11 +60,11 @@ Namespace PVscout.Gestellsystem.Lanvotra
             End Set
         End Property
 
-        Public Property Modul As PVModul
+        Public Property Modul As Galnelio.Artikel.PVModul
             Get
                 Return m_Modul
             End Get
-            Set(value As PVModul)
+            Set(value As Galnelio.Artikel.PVModul)
                 m_Modul = value
             End Set
         End Property
@@ -227,7 +227,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
         ' ##############################################################################################################################################################################################
         ' ## Konstruktor
         Public Sub New(ByVal p_Befestigungsmittel As Global.Lanvotra.Artikel.Haken, _
-                       ByVal p_Modul As PVModul, _
+                       ByVal p_Modul As Galnelio.Artikel.PVModul, _
                        ByVal p_Winddruck_kN_pro_m2 As Decimal, _
                        ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, _
                        ByVal p_Dachneigung_Grad As Decimal, _
@@ -705,7 +705,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Function getEndKlemme(ByVal p_PVModul As PVModul) As Global.Lanvotra.Artikel.Klemme
+        Public Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.Lanvotra.Artikel.Klemme
 
             ' The first clamp in database order that matches wins, so the order of the clamp table
             ' decides between several fitting clamps.
@@ -756,7 +756,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Function getMittelKlemme(ByVal p_PVModul As PVModul) As Global.Lanvotra.Artikel.Klemme
+        Public Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Global.Lanvotra.Artikel.Klemme
 
             ' This uses the same selection rules as getEndKlemme, but for mid clamps.
             For Each aktuelleKlemme As Global.Lanvotra.Artikel.Klemme In ModDatenbankLanvotra.getDatabaseKlemmenLanvotra()
@@ -799,7 +799,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Protected Function getSchraubeRahmenKlemmen(ByVal p_PVModul As PVModul, ByVal p_istEndklemme As Boolean) As Global.Lanvotra.Artikel.Schraube
+        Protected Function getSchraubeRahmenKlemmen(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_istEndklemme As Boolean) As Global.Lanvotra.Artikel.Schraube
 
             Dim rahmenschraube As Global.Lanvotra.Artikel.Schraube = Nothing
             Dim modulDicke As Decimal
@@ -887,7 +887,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
             Dim part As Global.Lanvotra.Artikel.Haken = Nothing
             Dim partString As String = Nothing
             Dim moduletype As Type = Nothing
-            Dim modulepart As PVModul = Nothing
+            Dim modulepart As Galnelio.Artikel.PVModul = Nothing
             Dim schneelastString As String = Nothing
             Dim winddruckString As String = Nothing
 
@@ -913,8 +913,8 @@ Namespace PVscout.Gestellsystem.Lanvotra
                 Case BasisGestellLanvotra.c_XML_ELEMENT_MODUL
                     ' The Typ attribute of Modul is ignored, so the module is always read as a
                     ' plain PVModul.
-                    moduletype = GetType(PVModul)
-                    modulepart = CType(moduletype.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), PVModul)
+                    moduletype = GetType(Galnelio.Artikel.PVModul)
+                    modulepart = CType(moduletype.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Galnelio.Artikel.PVModul)
                     Me.Modul = modulepart
                     Me.Modul.ReadXml(p_reader)
 
