@@ -510,6 +510,78 @@ Namespace PVscout.Dachzeichnung
 
 #End Region
 
+#Region "Generatordaten"
+
+        Public Property AbstandModuleHorizontal As Decimal
+        Public Property AbstandModuleVertikal As Decimal
+        Public Property AbstandModulreihen As Decimal
+        Public Property AnzahlFelder As Integer
+        Public Property AnzahlModulreihen As Integer
+        Public Property Belegung As Object
+        Public Property Berechnungsgrundlage As Object
+        Public Property Danr3 As Integer
+        Public Property LeistungGesamt As Double
+        Public Property MaxModulreihenzahl As String
+        Public Property Modulbreite As Decimal
+        Public Property Modulhoehe As Decimal
+        Public Property VerlustKabel As Double
+        Public Property VerlustWechselrichter As Double
+        Public Property VerlustVerschmutzung As Double
+        Public Property VerlustMismatch As Double
+        Public Property blechdickeSeite As Integer
+        Public Property blechdickerinne As Integer
+        Public Property blechdickeDachflaeche As Integer
+        Public Property blechdickeGiebel As Integer
+        Public Property blechdickeTraufe As Integer
+        Public Property mw_length As Single
+        Public Property mw_height As Single
+        Public Property periode_x As Integer
+        Public Property rasterjustieren_x As Integer
+        Public Property isDkAnzahlGesetzt As Boolean
+        Public Property AbstandDKNachAnzahl_cm As Decimal
+        Public Property BreiteDKNachAnzahl_cm As Decimal
+
+        ''' <summary>
+        ''' Übernimmt Dachart, Abmessungen, Ziegelraster und Dachkonstruktion; die Größe der
+        ''' Zeichnung ist Länge mal Höhe.
+        ''' </summary>
+        Public Sub DachzeichnungSetzen(p_Dachart As Galnelio.Typ.Dachart, p_Laenge As Single, p_Hoehe As Single, p_Periode_x As Integer, p_Rasterjustieren_x As Integer, p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion)
+            Me.Dachart = p_Dachart
+            Me.mw_length = p_Laenge
+            Me.mw_height = p_Hoehe
+            Me.periode_x = p_Periode_x
+            Me.rasterjustieren_x = p_Rasterjustieren_x
+            Me.DachKonstruktion = p_Dachkonstruktion
+            Me.Groesse = New SizeF(p_Laenge, p_Hoehe)
+        End Sub
+
+        ''' <summary>Setzt die Auslegung (die Verschaltung der Module) zurück.</summary>
+        Public Sub resetAuslegung(p_Verschaltung As Boolean)
+            If p_Verschaltung Then
+                Me.SetzeGesamteVerschaltungZurueck()
+            End If
+        End Sub
+
+        ''' <summary>Ein Dach ohne Module.</summary>
+        Public Function istLeer() As Boolean
+            Return Me.getAnzahlModule() = 0
+        End Function
+
+        ''' <summary>Die Maßpfeile der Dachzeichnung, senkrecht und waagerecht.</summary>
+        Public ReadOnly Property PfadeVertikal As System.Drawing.Drawing2D.GraphicsPath()
+            Get
+                Return Me.getPosVertikalePfeileEckpunkteVonLinksUnten_m()
+            End Get
+        End Property
+
+        Public ReadOnly Property PfadeHorizontal As System.Drawing.Drawing2D.GraphicsPath()
+            Get
+                Return Me.getPosHoriPfeileEckpunkteVonLinksUnten_m()
+            End Get
+        End Property
+
+#End Region
+
 #Region "Serialisieren"
 
         ''' <summary>Liest ein Element der Dachdaten; False, wenn es keines der Dachdaten ist.</summary>
