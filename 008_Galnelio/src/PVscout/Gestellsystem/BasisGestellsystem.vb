@@ -201,11 +201,40 @@ Namespace PVscout.Gestellsystem
             m_Modul = p_Modul
         End Sub
 
+        ''' <summary>
+        ''' Kopie: Modul und die drei Abstände der Vorlage.
+        ''' </summary>
+        Public Sub New(p_Vorlage As BasisGestellsystem)
+            m_vertikalModulAbstaend_m = p_Vorlage.m_vertikalModulAbstaend_m
+            m_horizontalModulAbstaend_m = p_Vorlage.m_horizontalModulAbstaend_m
+            m_endKlemmabstand_m = p_Vorlage.m_endKlemmabstand_m
+            m_Modul = p_Vorlage.m_Modul
+        End Sub
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestells.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Zeichnung die Höhe über dem Dach rechnet.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
         Public Function getStueckliste(ByVal p_Dachzeichung As Object) As List(Of IBillOfMaterialsItem) Implements IGestellsystem.getStueckliste
             Throw New NotImplementedException("Die Methode 'getStueckliste' wird noch nicht supported. Für zwahnreiche Positionen in der Zukunft müssen alle Adapter implementiert werden. Es ist wichtig pro zeichnen Element (Block) die Stückliste-Positionen zu erstellen inkl. Gesamtheit. Auch die Unterposition müssen berücksichtigt werden")
         End Function
 
-        Public Overridable Function Copy() As Object
+        Public Overridable Function Copy() As Object Implements IGestellsystem.Copy
             Return New BasisGestellsystem(Me)
         End Function
 
@@ -213,7 +242,7 @@ Namespace PVscout.Gestellsystem
         ''' Equality looks only at the module. Spacings and end-clamp gap are ignored, and two racks
         ''' without a module count as equal.
         ''' </summary>
-        Public Overloads Function Equals(other As Object) As Boolean Implements IEquatable(Of Object).Equals
+        Public Overrides Function Equals(other As Object) As Boolean Implements IEquatable(Of Object).Equals
             If other Is Nothing Then
                 Return False
             End If

@@ -336,9 +336,9 @@ Namespace PVscout.Gestellsystem
         Public Shared Function getGestellsystemTyp(p_gsys As PVscout.Dachzeichnung.BaseGestellsystem) As Gestellsystemtyp
 
             If TypeOf p_gsys Is PVscout.BaseGestellsystem.MelvaTo_OneFitsAll Then
-                If TypeOf p_gsys.IGestellsystem Is Galnelio.Gestellsystem.EinlagigMelvaTo Then
+                If TypeOf p_gsys.IGestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo Then
                     Return GALNELIO_EINLAGIG
-                ElseIf TypeOf p_gsys.IGestellsystem Is Galnelio.Gestellsystem.AufstaenderungMelvaTo Then
+                ElseIf TypeOf p_gsys.IGestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo Then
                     Return GALNELIO_AUFSTAENDERUNG
                 Else
                     Return GALNELIO_EINLAGIG

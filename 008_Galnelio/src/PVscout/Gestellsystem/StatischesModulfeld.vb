@@ -267,6 +267,20 @@ Namespace PVscout.Gestellsystem
             End Set
         End Property
 
+        ''' <summary>
+        ''' Ein Modulfeld ohne Module, Dach und Daten; die Gestellsysteme geben es als ihr IModulfeld zurück.
+        ''' </summary>
+        Public Sub New()
+            Me.EinrueckungMontageschieneProzent = STANDARDEINRUECKUNGMONTAGESCHIENEPROZENT
+        End Sub
+
+        ''' <summary>
+        ''' Prüft nach dem Verlängern, welche Module nicht auf Schienen liegen. Das Feld selbst kennt
+        ''' keine Schienen; die Gestellsysteme mit Schienen prüfen sie hier.
+        ''' </summary>
+        Protected Overridable Sub fehlerhafteModuleAufVerlaengernPruefen()
+        End Sub
+
         Public Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
             ' The modules are copied into the field's own list, so later changes to the caller's
             ' list do not affect the field. Passing Nothing makes AddRange throw.

@@ -13,6 +13,28 @@ Namespace PVscout.Gestellsystem
         Private m_SonnenEinfallswinkel_Grad As Decimal
         Private m_Aufstaenderungswinkel_Grad As Decimal
         Private m_Dachneigung_Grad As Decimal
+        Private Const c_XML_ELEMENT_SONNENEINFALLSWINKEL As String = "SonnenEinfallswinkel_Grad"
+        Private Const c_XML_ELEMENT_AUFSTAENDERUNGSWINKEL As String = "Aufstaenderungswinkel_Grad"
+        Private Const c_XML_ELEMENT_DACHNEIGUNG As String = "Dachneigung_Grad"
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Sonneneinfallswinkel_Grad As Decimal, ByVal p_Aufstaenderungswinkel_Grad As Decimal, ByVal p_Dachneigung_Grad As Decimal)
+            MyBase.New(p_Modul)
+            m_SonnenEinfallswinkel_Grad = p_Sonneneinfallswinkel_Grad
+            m_Aufstaenderungswinkel_Grad = p_Aufstaenderungswinkel_Grad
+            m_Dachneigung_Grad = p_Dachneigung_Grad
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As AufstaenderungMelvaTo)
+            MyBase.New(p_Vorlage)
+            m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+            m_Aufstaenderungswinkel_Grad = p_Vorlage.m_Aufstaenderungswinkel_Grad
+            m_Dachneigung_Grad = p_Vorlage.m_Dachneigung_Grad
+        End Sub
+
 
         Public Property Sonneneinfallswinkwel_Grad As Decimal
             Get
@@ -95,7 +117,7 @@ Namespace PVscout.Gestellsystem
         ''' <summary>
         ''' Nutzbarkeitsbreite für Hochkantmontage
         ''' </summary>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 ' Fixed at 1 m whatever the orientation.
                 Return 1
