@@ -181,6 +181,10 @@ Namespace PVscout.BaseGestellsystem
             End Get
         End Property
 
+        Public Sub New()
+            MyBase.New(PVscout.Gestellsystem.Hersteller.Calnovia.ToString())
+        End Sub
+
         ''' <summary>
         ''' legt neues Gestellsystem mit Ihren Komponenten und Standard Distanznutzung an
         ''' </summary>

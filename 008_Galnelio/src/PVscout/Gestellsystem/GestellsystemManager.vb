@@ -261,10 +261,10 @@ Namespace PVscout.Gestellsystem
         ''' </summary>
         ''' <param name="p_Dachart"></param>
         ''' <param name="p_Eindeckung"></param>
-        Public Shared Function getMoeglicheHersteller(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung) As List(Of Galnelio.Typ.Hersteller)
+        Public Shared Function getMoeglicheHersteller(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung) As List(Of Hersteller)
             ' Duplicates are dropped. Each manufacturer appears once, in the order its first type
             ' appears in getMoeglicheTypen. No suitable type gives an empty list.
-            getMoeglicheHersteller = New List(Of Galnelio.Typ.Hersteller)
+            getMoeglicheHersteller = New List(Of Hersteller)
             For Each item As Gestellsystemtyp In getMoeglicheTypen(p_Dachart, p_Eindeckung)
                 If Not getMoeglicheHersteller.Contains(item.Hersteller) Then
                     getMoeglicheHersteller.Add(item.Hersteller)
@@ -275,10 +275,10 @@ Namespace PVscout.Gestellsystem
         ''' <summary>
         ''' Gibt Liste aller möglichen Hersteller aus getMoeglicheTypen zurück
         ''' </summary>
-        Public Shared Function getMoeglicheHersteller() As List(Of Galnelio.Typ.Hersteller)
+        Public Shared Function getMoeglicheHersteller() As List(Of Hersteller)
             ' Same distinct, first-seen order as above, but over all listed types without the roof
             ' and covering filter.
-            getMoeglicheHersteller = New List(Of Galnelio.Typ.Hersteller)
+            getMoeglicheHersteller = New List(Of Hersteller)
             For Each item As Gestellsystemtyp In getMoeglicheTypen()
                 If Not getMoeglicheHersteller.Contains(item.Hersteller) Then
                     getMoeglicheHersteller.Add(item.Hersteller)
@@ -434,7 +434,7 @@ Namespace PVscout.Gestellsystem
                     ' The Stick variant is identified only by the rail type. It must equal the
                     ' database entry looked up by the name "Reduce Stick". Any other rail counts
                     ' as the plain Reduce variant.
-                    If TryCast(p_gsys.IGestellsystem, PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez).Schienentyp = PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Reduce Stick") Then
+                    If TryCast(p_gsys.IGestellsystem, PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez).Schienentyp = ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Reduce Stick") Then
                         Return IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
                     Else
                         Return IXRATEC_REDUCE_EINLAGIG_TRAPEZ
@@ -842,7 +842,7 @@ Namespace PVscout.Gestellsystem
                             Nothing,
                             Nothing,
                             False,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
+                            ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
                             False,
                             getSonnenEinfallsWinkel_grad(), 15, 0, datenDachzeichnung.Materialart
                             )
@@ -858,7 +858,7 @@ Namespace PVscout.Gestellsystem
                             Nothing,
                             Nothing,
                             False,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Reduce"),
+                            ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Reduce"),
                             False,
                             19, 0, 0, datenDachzeichnung.Materialart
                             )
@@ -871,10 +871,10 @@ Namespace PVscout.Gestellsystem
                             datenDachzeichnung.DachNeigung_grad,
                             datenDachzeichnung.DachKonstruktion,
                             datenDachzeichnung.HochsickenAnzeigen,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Blechfalz"),
+                            ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Blechfalz"),
                             Nothing,
                             False,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
+                            ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
                             False,
                             19, 0, 0, datenDachzeichnung.Materialart
                             )
@@ -887,10 +887,10 @@ Namespace PVscout.Gestellsystem
                             datenDachzeichnung.DachNeigung_grad,
                             datenDachzeichnung.DachKonstruktion,
                             datenDachzeichnung.HochsickenAnzeigen,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Kalzip"),
+                            ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Kalzip"),
                             Nothing,
                             False,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
+                            ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
                             False,
                             19, 0, 0, datenDachzeichnung.Materialart
                             )
@@ -903,10 +903,10 @@ Namespace PVscout.Gestellsystem
                             datenDachzeichnung.DachNeigung_grad,
                             datenDachzeichnung.DachKonstruktion,
                             datenDachzeichnung.HochsickenAnzeigen,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Relay 19"),
+                            ModDatenbankIXRATEC.getDatabaseHakenIXRATEC("Relay 19"),
                             Nothing,
                             False,
-                            PVscout.Datenbank.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
+                            ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("Aluminium"),
                             False,
                             19, 0, 0, datenDachzeichnung.Materialart
                             )
