@@ -140,7 +140,7 @@ Namespace PVscout.Dachzeichnung
             Get
                 ' On a flat roof the Gestellsystem must be set here, because it is read without a
                 ' Nothing check.
-                If Me.istFlachdach AndAlso Me.Gestellsystem.DachKonstruktionenAusrichtungVertikal Then Return True
+                If Me.istFlachDach(Me.Dachart) AndAlso Me.Gestellsystem.DachKonstruktionenAusrichtungVertikal Then Return True
                 ' On a pitched roof only a rafter roof gives vertical alignment.
                 If Me.DachKonstruktionsArt.Equals(Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then Return True
                 Return False
@@ -213,14 +213,14 @@ Namespace PVscout.Dachzeichnung
         Public Overrides Function getModulNeigung_grad(p_NurModulNeigungZurueckGeben As Boolean) As Integer
 
             ' Without a mounting system the base tilt is returned unscaled.
-            If Me.Gestellsystem Is Nothing Then Return MyBase.getModulNeigung_grad
+            If Me.Gestellsystem Is Nothing Then Return MyBase.getModulNeigung_grad(p_NurModulNeigungZurueckGeben)
             ' With system-dependent tilt and only the module tilt requested, the frame factor
             ' itself is returned as the tilt.
             If Me.NeigungSystemAbhaengig AndAlso p_NurModulNeigungZurueckGeben Then Return CInt(Me.Gestellsystem.ModulNeigungGestellFaktor)
 
             ' Otherwise the base tilt is scaled by the frame factor, so a base of 30 and a factor
             ' of 0.5 give 15. CInt rounds halves to even, so 12.5 becomes 12.
-            Return CInt(CDec(MyBase.getModulNeigung_grad) * Me.Gestellsystem.ModulNeigungGestellFaktor)
+            Return CInt(CDec(MyBase.getModulNeigung_grad(p_NurModulNeigungZurueckGeben)) * Me.Gestellsystem.ModulNeigungGestellFaktor)
 
         End Function
 

@@ -582,6 +582,83 @@ Namespace PVscout.Dachzeichnung
 
 #End Region
 
+#Region "Werte der Gestellsysteme und Masken"
+
+        Public Property Anstellwinkel As Integer
+            Get
+                Return Me.Aufstaenderungswinkel
+            End Get
+            Set(value As Integer)
+                Me.Aufstaenderungswinkel = value
+            End Set
+        End Property
+
+        Public Property AbstandSparren_cm As Decimal
+            Get
+                Return Me.AbstandDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.AbstandDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        Public Property BreiteSparren_cm As Decimal
+            Get
+                Return Me.BreiteDachkonstruktion_cm
+            End Get
+            Set(value As Decimal)
+                Me.BreiteDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        Public Property DichtfahnenLaenge_mm As Decimal
+        Public Property AnzahlBelegteMontageflaechen As Integer
+        Public Property MitLattung As Boolean
+        Public Property AbstandLattung_cm As Decimal
+        Public Property BreiteLattung_cm As Decimal
+        Public Property AbweichendeMasseVertikal As Boolean
+        Public Property AbstandDKVertikal_cm As Decimal
+        Public Property BreiteDKVertikal_cm As Decimal
+        Public Property AbstandReiheVonOben_cm As Decimal
+        Public Property AbstandModuleWaagerecht_mm As Double
+        Public Property AbstandModuleSenkrecht_mm As Double
+        Public Property Modulhoehe_mm As Double
+        Public Property modulAusrichtungRaw As SizeF
+        Public Property groesseTrapezform As SizeF
+        Public Property BereichFuerModuleNachNeigungswinkel As SizeF
+        Public Property breite_quer_mm As Double
+        Public Property breite_laengs_mm As Double
+        Public Property ausrichtung_quer_mm As Double
+        Public Property ausrichtung_laengs_mm As Double
+        Public Property hoeheRand_m As Double
+        Public Property breiteRand_m As Double
+        Public Property Ueberstand As Double
+        Public Property Profilart As Object
+        Public Property DachkonstruktionEingezeichnet As Boolean
+        Public Property AusrichtungAutoAnpassen As Boolean
+        Public Property contains_Eindeckung_ziegelsysteme_senkrecht As Boolean
+        Public Property IstGrundschieneVorgegeben As Boolean
+        Public Property Grundschiene As Object
+        Public Property DachElementHauptfeld As Object
+        Public Property DachAusrichtungModul As Object
+        Public Property DachAusrichtungSchiene As Object
+        Public Property Dachflaechen As New List(Of Object)
+
+        ''' <summary>Ob für die Ausrichtung (hochkant/quer) alle Flächen des Daches konstruiert sind.</summary>
+        Public Function AlleFlaechenKonstruiert(p_Hochkant As Boolean) As Boolean
+            Return Me.DachkonstruktionEingezeichnet
+        End Function
+
+        ''' <summary>
+        ''' Ob die Grundschienen parallel zur Dachkonstruktion laufen. Hochkant liegen die Modulschienen
+        ''' waagerecht und die Grundschienen senkrecht darunter, also parallel zu senkrechter Konstruktion.
+        ''' </summary>
+        Public Function GrundschienenParallelZurDk(p_Hochkant As Boolean) As Boolean
+            Return Me.DachKonstruktionenAusrichtungVertikal = p_Hochkant
+        End Function
+
+#End Region
+
 #Region "Serialisieren"
 
         ''' <summary>Liest ein Element der Dachdaten; False, wenn es keines der Dachdaten ist.</summary>
