@@ -15,7 +15,7 @@ Partial Public Class Haken
                 ' The flag is stored before the lookup. It is recorded even when no table is found
                 ' for it.
                 m_MitAufsitz = p_MitAufsitz
-                Dim l_Resourcemanager = My.Resources.ResourceManager
+                Dim l_Resourcemanager = Global.My.Resources.ResourceManager
                 ' Len returns 0 for Nothing, so an unset Art skips the lookup just as an empty one
                 ' does.
                 Dim l_Zusatztext As String = Art

@@ -68,7 +68,7 @@ Partial Public Class Schienentyp
 	''' </summary>
 	Public Property StatikWerteTabelle() As StatikWerteTabelle
 		Get
-			m_StatikWerteTabelle = New StatikWerteTabelle(New StringReader(My.Resources.ResourceManager.GetString(Me.Bezeichnung)))
+			m_StatikWerteTabelle = New StatikWerteTabelle(New StringReader(Global.My.Resources.ResourceManager.GetString(Me.Bezeichnung)))
 			Return m_StatikWerteTabelle
 		End Get
 		Set(ByVal value As StatikWerteTabelle)
@@ -290,6 +290,35 @@ Partial Public Class Schienentyp
 #End Region
 
 #Region "Konstruktor"
+
+	Public Sub New()
+		MyBase.New()
+	End Sub
+
+	''' <summary>
+	''' Kopierkonstruktor (Clone): alle Werte der Vorlage, die Listen als eigene Kopien.
+	''' </summary>
+	Public Sub New(ByVal p_Schienentyp As Schienentyp)
+		MyBase.New()
+		m_StatikWerteTabelle = p_Schienentyp.m_StatikWerteTabelle
+		If Not p_Schienentyp.m_Arten Is Nothing Then m_Arten = New List(Of Profilart)(p_Schienentyp.m_Arten)
+		m_Name = p_Schienentyp.m_Name
+		m_Kabelkanal = p_Schienentyp.m_Kabelkanal
+		m_Bezeichnung = p_Schienentyp.m_Bezeichnung
+		If Not p_Schienentyp.m_PassendeBasisSchienenTypen Is Nothing Then m_PassendeBasisSchienenTypen = New List(Of Schienentyp)(p_Schienentyp.m_PassendeBasisSchienenTypen)
+		If Not p_Schienentyp.m_PassendeModultraegerSchienenTypen Is Nothing Then m_PassendeModultraegerSchienenTypen = New List(Of Schienentyp)(p_Schienentyp.m_PassendeModultraegerSchienenTypen)
+		If Not p_Schienentyp.m_PassendeBasisschienenKeys Is Nothing Then m_PassendeBasisschienenKeys = New List(Of String)(p_Schienentyp.m_PassendeBasisschienenKeys)
+		If Not p_Schienentyp.m_PassendeModultraegerschienenKeys Is Nothing Then m_PassendeModultraegerschienenKeys = New List(Of String)(p_Schienentyp.m_PassendeModultraegerschienenKeys)
+		m_MontageMoeglichkeit = p_Schienentyp.m_MontageMoeglichkeit
+		m_A_mm2 = p_Schienentyp.m_A_mm2
+		m_Wy_cm3 = p_Schienentyp.m_Wy_cm3
+		m_Wz_cm3 = p_Schienentyp.m_Wz_cm3
+		m_Iy_cm4 = p_Schienentyp.m_Iy_cm4
+		m_Iz_cm4 = p_Schienentyp.m_Iz_cm4
+		m_B_mm = p_Schienentyp.m_B_mm
+		m_H_mm = p_Schienentyp.m_H_mm
+		m_G_kgProM = p_Schienentyp.m_G_kgProM
+	End Sub
 
 	''' <summary>
 	''' Erzeugt Schienentyp Objekt, um daraus weitere Typen zu erzeugen

@@ -9,6 +9,41 @@ Namespace PVscout.Gestellsystem.Calnovia
     Inherits BasisGestellCalnovia
     Implements IZweidimensionalesGestell
 
+      Public Sub New()
+          MyBase.New()
+      End Sub
+
+      ''' <summary>
+      ''' Aufständerung: Holzschraube, Stütze, Modulträger- und Bodenschiene, Sonneneinfalls- und Aufständerungswinkel.
+      ''' Die Optionen der Dachanbindung (Sims, Zwischensims, First, Traufe, Folie, Pappe) und die Zahl der Pfetten gehören zum Aufruf; das System hält keine davon.
+      ''' </summary>
+      Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean, _
+              ByVal p_VerbindetSimsMitDach As Boolean, ByVal p_VerbindetZwischensimsMitDach As Boolean, ByVal p_VerbindetFirstMitDach As Boolean, ByVal p_MitFirstAnpassung As Boolean, _
+              ByVal p_ModuleAufFolie As Boolean, ByVal p_ModuleAufPappe As Boolean, ByVal p_VerbindetTraufeMitDach As Boolean, ByVal p_MitTraufenAnpassung As Boolean, _
+              ByVal p_Holzschraube As Global.Calnovia.Artikel.Schraube, ByVal p_Stuetze As Global.Calnovia.Artikel.Stuetze, _
+              ByVal p_ModulTraegerSchienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_BodenSchienentyp As Global.Calnovia.Typ.Schienentyp, _
+              ByVal p_SonnenEinfallswinkel_Grad As Decimal, ByVal p_Aufstaenderungswinkel_Grad As Decimal, ByVal p_AnzahlPfetten As Decimal, ByVal p_AbstandDK_cm As Decimal)
+          MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+          Me.Holzschraube = p_Holzschraube
+          Me.Stuetze = p_Stuetze
+          Me.ModulTraegerSchienentyp = p_ModulTraegerSchienentyp
+          Me.BodenSchienentyp = p_BodenSchienentyp
+          m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+          m_Aufstaenderungswinkel_Grad = p_Aufstaenderungswinkel_Grad
+          Me.AbstandDK_cm = p_AbstandDK_cm
+      End Sub
+
+      Public Sub New(ByVal p_Vorlage As Aufstaenderung)
+          MyBase.New(p_Vorlage)
+          Me.Holzschraube = p_Vorlage.Holzschraube
+          Me.Stuetze = p_Vorlage.Stuetze
+          Me.ModulTraegerSchienentyp = p_Vorlage.ModulTraegerSchienentyp
+          Me.BodenSchienentyp = p_Vorlage.BodenSchienentyp
+          m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+          m_Aufstaenderungswinkel_Grad = p_Vorlage.m_Aufstaenderungswinkel_Grad
+      End Sub
+
+
 #Region "Felder"
     Private m_Stuetze As Global.Calnovia.Artikel.Stuetze
     Private m_Holzschraube As Global.Calnovia.Artikel.Schraube

@@ -21,6 +21,32 @@ Namespace PVscout.Gestellsystem.Calnovia
     Public MustInherit Class BasisGestellCalnovia
         Inherits BasisGestellsystem
 
+        Protected Sub New()
+            MyBase.New()
+        End Sub
+
+        Protected Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+        End Sub
+
+        ''' <summary>
+        ''' Kopie: die Werte der Basis und die Stücklisten-Optionen der Vorlage.
+        ''' </summary>
+        Protected Sub New(ByVal p_Vorlage As BasisGestellCalnovia)
+            MyBase.New(p_Vorlage)
+            Me.KlickTop = p_Vorlage.KlickTop
+            Me.Schiene6MeterVerwenden = p_Vorlage.Schiene6MeterVerwenden
+            Me.RapidKlemmeVerwenden = p_Vorlage.RapidKlemmeVerwenden
+            Me.KralleKlemmeVerwenden = p_Vorlage.KralleKlemmeVerwenden
+            Me.EloxierteKlemmenVerwenden = p_Vorlage.EloxierteKlemmenVerwenden
+            Me.UnterlegplatteVerwenden = p_Vorlage.UnterlegplatteVerwenden
+            Me.AltenKabelClipVerwenden = p_Vorlage.AltenKabelClipVerwenden
+            Me.Erdungsmittelklemme = p_Vorlage.Erdungsmittelklemme
+            Me.GewuenschteStangenLaengeFuerStuecklistenBerechnung_m = p_Vorlage.GewuenschteStangenLaengeFuerStuecklistenBerechnung_m
+            Me.AbstandDK_cm = p_Vorlage.AbstandDK_cm
+        End Sub
+
+
 #Region "Eigenschaften"
 
         '---------------------------- 

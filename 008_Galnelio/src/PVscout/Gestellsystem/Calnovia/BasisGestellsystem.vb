@@ -12,6 +12,20 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public MustInherit Class BasisGestellsystem
     Implements IGestellsystem
 
+    ''' <summary>
+    ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+    ''' </summary>
+    Protected Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Kopie: Befestigungsmittel, Modul, Lasten, Dachneigung und Aufliegen der Vorlage.
+    ''' </summary>
+    Protected Sub New(ByVal p_Vorlage As BasisGestellsystem)
+        Me.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.Mitaufliegen)
+    End Sub
+
+
     Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL As String = "Befestigungsmittel"
     Protected Const c_XML_ELEMENT_MODUL As String = "Modul"
     Protected Const c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2 As String = "Winddruck_kN_pro_m2"

@@ -5,6 +5,38 @@ Option Infer Off
 Namespace PVscout.Gestellsystem.Calnovia
 Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' FixZ aus Haken, Modul, Lasten, Schiene, Holzschraube, Dachkonstruktion und den FixZ-Parametern.
+    ''' Die Optionen der Dachanbindung (Sims, Zwischensims, First, Traufe, Folie, Pappe) und die Zahl der Pfetten gehören zum Aufruf; das System hält keine davon.
+    ''' </summary>
+    Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean, _
+            ByVal p_VerbindetSimsMitDach As Boolean, ByVal p_VerbindetZwischensimsMitDach As Boolean, ByVal p_VerbindetFirstMitDach As Boolean, ByVal p_MitFirstAnpassung As Boolean, _
+            ByVal p_ModuleAufFolie As Boolean, ByVal p_ModuleAufPappe As Boolean, ByVal p_VerbindetTraufeMitDach As Boolean, ByVal p_MitTraufenAnpassung As Boolean, _
+            ByVal p_Schienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_Holzschraube As Global.Calnovia.Artikel.Schraube, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, _
+            ByVal p_AnzahlPfetten As Decimal, ByVal p_TrapezAktiv As Boolean, ByVal p_AbstandDK_cm As Decimal, ByVal p_FixZParameter As FixZParameter)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+        m_Schienentyp = p_Schienentyp
+        m_Holzschraube = p_Holzschraube
+        m_Dachkonstruktion = p_Dachkonstruktion
+        m_TrapezAktiv = p_TrapezAktiv
+        m_FixZParameter = p_FixZParameter
+        Me.AbstandDK_cm = p_AbstandDK_cm
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As FixZ)
+        MyBase.New(p_Vorlage)
+        m_Schienentyp = p_Vorlage.m_Schienentyp
+        m_Holzschraube = p_Vorlage.m_Holzschraube
+        m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+        m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        m_FixZParameter = p_Vorlage.m_FixZParameter
+    End Sub
+
+
 #Region "Fields"
 
     Private Const c_SCHIENENBREITEEINDIMENSIONAL As Decimal = 0.1D

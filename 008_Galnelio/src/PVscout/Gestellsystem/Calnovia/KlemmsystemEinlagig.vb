@@ -15,6 +15,36 @@ Namespace PVscout.Gestellsystem.Calnovia
         Inherits BasisGestellCalnovia
         Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Einlagiges Klemmsystem aus Haken, Modul, Lasten, Schiene, Holzschraube und Dachkonstruktion.
+        ''' Die Optionen der Dachanbindung (Sims, Zwischensims, First, Traufe, Folie, Pappe) und die Zahl der Pfetten gehören zum Aufruf; das System hält keine davon.
+        ''' </summary>
+        Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean, _
+                ByVal p_VerbindetSimsMitDach As Boolean, ByVal p_VerbindetZwischensimsMitDach As Boolean, ByVal p_VerbindetFirstMitDach As Boolean, ByVal p_MitFirstAnpassung As Boolean, _
+                ByVal p_ModuleAufFolie As Boolean, ByVal p_ModuleAufPappe As Boolean, ByVal p_VerbindetTraufeMitDach As Boolean, ByVal p_MitTraufenAnpassung As Boolean, _
+                ByVal p_Schienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_Holzschraube As Global.Calnovia.Artikel.Schraube, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, _
+                ByVal p_AnzahlPfetten As Decimal, ByVal p_TrapezAktiv As Boolean, ByVal p_AbstandDK_cm As Decimal)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+            Me.Schienentyp = p_Schienentyp
+            Me.Holzschraube = p_Holzschraube
+            Me.Dachkonstruktion = p_Dachkonstruktion
+            Me.TrapezAktiv = p_TrapezAktiv
+            Me.AbstandDK_cm = p_AbstandDK_cm
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As KlemmsystemEinlagig)
+            MyBase.New(p_Vorlage)
+            Me.Schienentyp = p_Vorlage.Schienentyp
+            Me.Holzschraube = p_Vorlage.Holzschraube
+            Me.Dachkonstruktion = p_Vorlage.Dachkonstruktion
+            Me.TrapezAktiv = p_Vorlage.TrapezAktiv
+        End Sub
+
+
 #Region "Deklarationen"
 
         Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.02D

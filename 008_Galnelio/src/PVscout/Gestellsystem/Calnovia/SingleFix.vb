@@ -17,6 +17,31 @@ Namespace PVscout.Gestellsystem.Calnovia
         Inherits BasisGestellCalnovia
         Implements IEindimensionalesGestellsystem
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' SingleFix aus Haken, Modul, Lasten, Schiene und Dachkonstruktion.
+        ''' Die Optionen der Dachanbindung (Sims, Zwischensims, First, Traufe, Folie, Pappe) und die Zahl der Pfetten gehören zum Aufruf; das System hält keine davon.
+        ''' </summary>
+        Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean, _
+                ByVal p_VerbindetSimsMitDach As Boolean, ByVal p_VerbindetZwischensimsMitDach As Boolean, ByVal p_VerbindetFirstMitDach As Boolean, ByVal p_MitFirstAnpassung As Boolean, _
+                ByVal p_ModuleAufFolie As Boolean, ByVal p_ModuleAufPappe As Boolean, ByVal p_VerbindetTraufeMitDach As Boolean, ByVal p_MitTraufenAnpassung As Boolean, _
+                ByVal p_Schienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_AnzahlPfetten As Decimal, ByVal p_AbstandDK_cm As Double)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+            m_Schienentyp = p_Schienentyp
+            m_Dachkonstruktion = p_Dachkonstruktion
+            Me.AbstandDK_cm = p_AbstandDK_cm
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As SingleFix)
+            MyBase.New(p_Vorlage)
+            m_Schienentyp = p_Vorlage.m_Schienentyp
+            m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+        End Sub
+
+
 #Region "Instanzeigenschaften"
 
         ''<summary>

@@ -14,6 +14,34 @@ Namespace PVscout.Gestellsystem.Calnovia
     Partial Public Class ZweilaigigesKlemmsystem
         Inherits BasisGestellCalnovia
         Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Zweilagiges Klemmsystem: die einlagige Schiene trägt die Module, die zweite Lage darunter ist der Grundträger.
+        ''' Die Optionen der Dachanbindung (Sims, Zwischensims, First, Traufe, Folie, Pappe) und die Zahl der Pfetten gehören zum Aufruf; das System hält keine davon.
+        ''' </summary>
+        Public Sub New(ByVal p_Befestigungsmittel As Global.Calnovia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_MitAufliegen As Boolean, _
+                ByVal p_VerbindetSimsMitDach As Boolean, ByVal p_VerbindetZwischensimsMitDach As Boolean, ByVal p_VerbindetFirstMitDach As Boolean, ByVal p_MitFirstAnpassung As Boolean, _
+                ByVal p_ModuleAufFolie As Boolean, ByVal p_ModuleAufPappe As Boolean, ByVal p_VerbindetTraufeMitDach As Boolean, ByVal p_MitTraufenAnpassung As Boolean, _
+                ByVal p_ModulTraegerschienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.Calnovia.Typ.Schienentyp, ByVal p_Holzschraube As Global.Calnovia.Artikel.Schraube, _
+                ByVal p_AnzahlPfetten As Decimal, ByVal p_AbstandDK_cm As Decimal)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_MitAufliegen)
+            Me.ModulTraegerschienentyp = p_ModulTraegerschienentyp
+            Me.GrundTraegerschienentyp = p_GrundTraegerschienentyp
+            Me.Holzschraube = p_Holzschraube
+            Me.AbstandDK_cm = p_AbstandDK_cm
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As ZweilaigigesKlemmsystem)
+            MyBase.New(p_Vorlage)
+            Me.ModulTraegerschienentyp = p_Vorlage.ModulTraegerschienentyp
+            Me.GrundTraegerschienentyp = p_Vorlage.GrundTraegerschienentyp
+            Me.Holzschraube = p_Vorlage.Holzschraube
+        End Sub
+
         Private m_AnzahlGrundtraegerVerbinder As Integer
         Private m_AnzahlModultraegerVerbinder As Integer
         Private m_BerechnenGrundtraegerVerbinder As Boolean
