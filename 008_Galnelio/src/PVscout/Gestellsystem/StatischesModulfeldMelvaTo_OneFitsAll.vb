@@ -5,6 +5,11 @@ Namespace PVscout.Gestellsystem
 Public Class StatischesModulfeldMelvaTo_OneFitsAll
     Inherits StatischesModulfeld
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+
     Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
     Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 

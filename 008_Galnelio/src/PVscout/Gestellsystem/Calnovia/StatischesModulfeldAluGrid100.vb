@@ -11,6 +11,11 @@ Namespace PVscout.Gestellsystem.Calnovia
     Public Class StatischesModulfeldAluGrid100
         Inherits StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+
         Public Property Schienen As List(Of Controls.Rail)
             Get
                 ' The list is created on first access, so a setter call with Nothing is followed

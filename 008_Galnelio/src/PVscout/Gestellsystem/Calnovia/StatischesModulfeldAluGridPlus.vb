@@ -5,6 +5,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class StatischesModulfeldAluGridPlus
     Inherits StatischesModulfeld
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+
 #Region "Eigenschaften"
     Private m_Schienen As List(Of Rail)
     Private m_luecken As List(Of RectangleF)

@@ -5,6 +5,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class StatischesModulfeldAluGrid100Plus
     Inherits PVscout.Gestellsystem.Calnovia.StatischesModulfeldAluGrid100
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+
     ''' <summary>
     ''' Instances are created only by the shared field-building function.
     ''' </summary>

@@ -10,6 +10,11 @@ Namespace PVscout.Gestellsystem.Calnovia
   Public Class StatischesModulfeldEinlagigKlemmen
     Inherits StatischesModulfeld
 
+      Public Sub New()
+          MyBase.New()
+      End Sub
+
+
 #Region "Attribute"
     Private m_Schienen As List(Of Rail)
     Private m_BefestigungsPunkte As List(Of RafterPoint)

@@ -18,6 +18,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class StatischesModulfeldFixZ
     Inherits StatischesModulfeld
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+
     ''' <summary>
     ''' Ermittelt alle Module die zusammenhängend in einer Reihe oder Spalte liegen
     ''' und stellt sie zu einem Modulfeld zusammen

@@ -14,6 +14,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class StatischesModulfeldSingleFix
     Inherits StatischesModulfeld
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+
 #Region " Deklarationen "
     Private m_AnzahlEndklemmen As Integer = 0
     Private m_AnzahlMittelklemmen As Integer = 0

@@ -19,6 +19,11 @@ Namespace PVscout.Gestellsystem.Calnovia
     Public Class StatischesModulfeldZweilagigesKlemmsystem
         Inherits StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+
 #Region "Schienen"
 
         Private m_GrundSchienen As List(Of Rail)

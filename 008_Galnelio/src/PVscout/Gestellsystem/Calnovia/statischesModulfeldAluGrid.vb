@@ -10,6 +10,11 @@ Namespace PVscout.Gestellsystem.Calnovia
     Public Class StatischesModulfeldAluGrid
         Inherits StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+
         ''' <summary>
         ''' This is private, so fields are only created by the grouping functions below.
         ''' </summary>
