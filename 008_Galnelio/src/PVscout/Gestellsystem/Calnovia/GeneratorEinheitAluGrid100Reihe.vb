@@ -6,6 +6,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class GeneratorEinheitAluGrid100Reihe
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
 #Region " Methodes "
 
 #Region " Einheiten "

@@ -7,6 +7,11 @@ Namespace PVscout.Gestellsystem.Calnovia
 Public Class GeneratorEinheitAluGrid100Spalte
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitSpalte
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
 #Region " Methodes "
 
 #Region " Einheiten "
