@@ -290,6 +290,7 @@ Partial Public Class FrmProgrammSetting
         ' 2nd Edi
         chkSpeicherDiagrammEinspaltig.Visible = ModStyleVerwaltung.Akku2ndEditionAktiv()
         chkAusdruckSW.Visible = True
+        writeValuesErweitert(p_applicationSettings)
 
     End Sub
 #End Region

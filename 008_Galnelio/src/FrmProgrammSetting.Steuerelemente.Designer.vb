@@ -239,6 +239,7 @@ Partial Class FrmProgrammSetting
         flow_pAllgemein.Controls.Add(Me.buAktuellesPVM)
         flow_pAllgemein.Controls.Add(Me.pStandort)
         flow_pAllgemein.Controls.Add(Me.pVKAufschlaege)
+        initErweiterteSteuerelemente(flow_pAllgemein)
         Me.pAllgemein.Controls.Add(flow_pAllgemein)
         Me.pAllgemein.Name = "pAllgemein"
         Me.pAllgemein.Dock = System.Windows.Forms.DockStyle.Fill

@@ -165,6 +165,18 @@ Namespace Galnelio.Standort
         End Sub
 
         ''' <summary>
+        ''' Wie New(Pfad, ID); findet sich keine Datei zur ID, gilt der übergebene Dateiname. Die
+        ''' beiden letzten Angaben geben die Aufrufer uneinheitlich (Zonen-, Länder-, Toleranztexte)
+        ''' und werden nicht gelesen.
+        ''' </summary>
+        Public Sub New(ByVal p_PfadStandorte As String, ByVal p_kompletteStandortID As String, ByVal p_Dateiname As String, ByVal p_Angabe1 As Object, ByVal p_Angabe2 As Object)
+            Me.New(p_PfadStandorte, p_kompletteStandortID)
+            If String.IsNullOrEmpty(m_filename) Then
+                m_filename = p_Dateiname
+            End If
+        End Sub
+
+        ''' <summary>
         ''' Die erste Zeile nennt den Dateityp; der Kopf wird mit dem Leser dieses Typs gelesen.
         ''' </summary>
         Private Sub leseStandortHeader(ByVal p_fileR As StreamReader)
