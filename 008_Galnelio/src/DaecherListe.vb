@@ -201,6 +201,11 @@ Public Class DaecherListe
         End If
     End Sub
 
+    ''' <summary>Speichert die Daten eines Dachs in der Liste, wie aktualisiereDach.</summary>
+    Public Sub Speichern(ByVal p_Dach As Object)
+        aktualisiereDach(TryCast(p_Dach, Dachzeichnung.Data.Dachzeichnung))
+    End Sub
+
     ''' <summary>
     ''' Returns the lowest ID because of the sort order, or -1 when the list is empty.
     ''' </summary>

@@ -65,6 +65,109 @@ Namespace Galnelio.Standort
             End Get
         End Property
 
+        ''' <summary>
+        ''' Lage, Zonen, Temperaturen und Schlüssel des Standorts unter den Namen, unter denen
+        ''' ModPVscout, Projekt und die Standortmaske sie lesen.
+        ''' </summary>
+        Public ReadOnly Property Breitengrad() As Single
+            Get
+                Return GeoBreite_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Geobreite() As Single
+            Get
+                Return GeoBreite_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Latitude() As Single
+            Get
+                Return GeoBreite_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Breite() As Single
+            Get
+                Return GeoBreite_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Laengengrad() As Single
+            Get
+                Return GeoLaenge_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Longitude() As Single
+            Get
+                Return GeoLaenge_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Laenge() As Single
+            Get
+                Return GeoLaenge_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Hoehe() As Integer
+            Get
+                Return Hoehe_NN_m
+            End Get
+        End Property
+
+        Public ReadOnly Property Windlastzone() As Typ.Windlastzone
+            Get
+                Return getWindlastZone_Zone()
+            End Get
+        End Property
+
+        Public ReadOnly Property Schneelastzone() As Typ.Schneelastzone
+            Get
+                Return getSchneelastZone_Zone()
+            End Get
+        End Property
+
+        Public ReadOnly Property MinTemperatur() As Single
+            Get
+                Return minTemperaturModul_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property MaxTemperatur() As Single
+            Get
+                Return maxTemperaturModul_grad
+            End Get
+        End Property
+
+        Public ReadOnly Property KompletteStandortId() As String
+            Get
+                Return IDKomplett
+            End Get
+        End Property
+
+        Public ReadOnly Property StandortId() As String
+            Get
+                Return ID
+            End Get
+        End Property
+
+        Public ReadOnly Property StandortLieferant() As Typ.Lieferant
+            Get
+                Return Lieferant
+            End Get
+        End Property
+
+        ''' <summary>Die Auslegungsverhältnisse für Azimut und Neigung (die Aufrufer nennen den Azimut zuerst).</summary>
+        Public Function getMinAuslegungsverhaeltnis(ByVal p_KlartextFileR As StreamReader, ByVal p_Azimut As Integer, ByVal p_Neigung As Integer) As Single
+            Return getMinAuslegungsverhaeltnis_prozent(p_KlartextFileR, p_Neigung, p_Azimut)
+        End Function
+
+        Public Function getMaxAuslegungsverhaeltnis(ByVal p_KlartextFileR As StreamReader, ByVal p_Azimut As Integer, ByVal p_Neigung As Integer) As Single
+            Return getMaxAuslegungsverhaeltnis_prozent(p_KlartextFileR, p_Neigung, p_Azimut)
+        End Function
+
         ''' <summary>Schreibt eine Protokollzeile auf die Konsole.</summary>
         Private Shared Sub Log(ByVal p_Level As Integer, ByVal p_Ort As Object, ByVal p_Code As Object, ByVal p_Meldung As String)
             Console.WriteLine("Standort [" & CStr(p_Level) & "] " & CStr(p_Ort) & " " & CStr(p_Code) & ": " & p_Meldung)

@@ -1,0 +1,277 @@
+''' <summary>
+''' Die Namen, unter denen die übrigen Dateien die Werte des Projekts lesen und setzen: jeder
+''' führt auf den Wert, den das Projekt unter seinem eigenen Namen hält und speichert.
+''' </summary>
+Partial Public Class Projekt
+
+#Region "Kunde und Projektdaten"
+
+    ''' <summary>Der Kunde des Projekts (Kundendaten).</summary>
+    Public Property HauptKunde() As Galnelio.Kontakt.Kundendaten
+        Get
+            Return m_Kundendaten
+        End Get
+        Set(value As Galnelio.Kontakt.Kundendaten)
+            m_Kundendaten = value
+        End Set
+    End Property
+
+    Public Function getKunde() As Galnelio.Kontakt.Kundendaten
+        Return m_Kundendaten
+    End Function
+
+    ''' <summary>Der Name des Kunden; leer ohne Kundendaten.</summary>
+    Public ReadOnly Property Kundenname() As String
+        Get
+            If m_Kundendaten Is Nothing Then Return String.Empty
+            Return m_Kundendaten.Name
+        End Get
+    End Property
+
+    ''' <summary>Der Projektname der Projektdaten; leer ohne Projektdaten.</summary>
+    Public ReadOnly Property Projekttitel() As String
+        Get
+            If m_Projektdaten Is Nothing Then Return String.Empty
+            Return m_Projektdaten.Projektname
+        End Get
+    End Property
+
+    ''' <summary>Die ID der Projektdaten; leer ohne Projektdaten.</summary>
+    Public ReadOnly Property ProjektID() As String
+        Get
+            If m_Projektdaten Is Nothing Then Return String.Empty
+            Return m_Projektdaten.ProjektID
+        End Get
+    End Property
+
+    ''' <summary>Die Projektdatei mit Pfad (getName, getProjektname, getPath).</summary>
+    Public Function getName() As String
+        Return ProjektdateiNameMitPfad
+    End Function
+
+    Public Function getProjektname() As String
+        Return ProjektdateiNameMitPfad
+    End Function
+
+    Public Function getPath() As String
+        Return ProjektdateiNameMitPfad
+    End Function
+
+#End Region
+
+#Region "Auslegung"
+
+    ''' <summary>Die Auslegung des Projekts: die gehaltene Kombinationsliste (Kombination).</summary>
+    Public Property Auslegung() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombination
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombination = value
+        End Set
+    End Property
+
+    Public ReadOnly Property DataListKomponenten() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombination
+        End Get
+    End Property
+
+    ''' <summary>Die Liste der Kombinationen, aus der die Auslegung gewählt wird (KombinationListe).</summary>
+    Public ReadOnly Property ListeKombis() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+    End Property
+
+    Public Property AuslegungsverhaeltnisManuell() As Boolean
+        Get
+            Return ManuellesAuslegungsveraheltnis
+        End Get
+        Set(value As Boolean)
+            ManuellesAuslegungsveraheltnis = value
+        End Set
+    End Property
+
+    Public ReadOnly Property MinAuslegungsverhaeltnis_prozent() As Decimal
+        Get
+            Return MinAuslegungsverhaeltnis
+        End Get
+    End Property
+
+    Public ReadOnly Property MaxAuslegungsverhaeltnis_prozent() As Decimal
+        Get
+            Return MaxAuslegungsverhaeltnis
+        End Get
+    End Property
+
+    Public ReadOnly Property TemperaturenManuell() As Boolean
+        Get
+            Return ManuelleModulTemperatur
+        End Get
+    End Property
+
+    Public ReadOnly Property MaxTemperaturModul_grad() As Decimal
+        Get
+            Return MaxModulTemperatur
+        End Get
+    End Property
+
+    Public ReadOnly Property MinTemperaturModulUoc_grad() As Decimal
+        Get
+            Return MinModulTemperaturUoc
+        End Get
+    End Property
+
+    Public ReadOnly Property MinTemperaturModulUmpp_grad() As Decimal
+        Get
+            Return MinModulTemperaturUmpp
+        End Get
+    End Property
+
+    Public Property LeistungsfaktorCosPhi() As Decimal
+        Get
+            Return Leistungsfaktor_CosPhi
+        End Get
+        Set(value As Decimal)
+            Leistungsfaktor_CosPhi = value
+        End Set
+    End Property
+
+#End Region
+
+#Region "Standort und Lasten"
+
+    ''' <summary>Die Geodaten des Projekts: sein Standort (Geobreite ...).</summary>
+    Public ReadOnly Property Geodaten() As Galnelio.Standort.Standort
+        Get
+            Return Standort
+        End Get
+    End Property
+
+    Public Property Tiefland() As Boolean
+        Get
+            Return NorddeutschesTiefland
+        End Get
+        Set(value As Boolean)
+            NorddeutschesTiefland = value
+        End Set
+    End Property
+
+    Public Property Kuestenabstand() As Decimal
+        Get
+            Return AbstandZurMeeresKueste_km
+        End Get
+        Set(value As Decimal)
+            AbstandZurMeeresKueste_km = value
+        End Set
+    End Property
+
+    Public Property Stadtabstand() As Decimal
+        Get
+            Return AbstandStadtrand_km
+        End Get
+        Set(value As Decimal)
+            AbstandStadtrand_km = value
+        End Set
+    End Property
+
+    ''' <summary>Schnee- und Windlast von Hand eingegeben (LasteingabeManuell).</summary>
+    Public Property Useschneewindeingeben() As Boolean
+        Get
+            Return LasteingabeManuell
+        End Get
+        Set(value As Boolean)
+            LasteingabeManuell = value
+        End Set
+    End Property
+
+    Public Property Schneelast() As Decimal
+        Get
+            Return SchneelastAmBoden_Manuell
+        End Get
+        Set(value As Decimal)
+            SchneelastAmBoden_Manuell = value
+        End Set
+    End Property
+
+    Public Property Windlast() As Decimal
+        Get
+            Return Windgeschwindigkeit_Manuell
+        End Get
+        Set(value As Decimal)
+            Windgeschwindigkeit_Manuell = value
+        End Set
+    End Property
+
+#End Region
+
+#Region "Dächer und Stückliste"
+
+    ''' <summary>Die Dächer des Projekts (Daecherliste).</summary>
+    Public ReadOnly Property Dachzeichnungen() As DaecherListe
+        Get
+            Return Daecherliste
+        End Get
+    End Property
+
+    Public Function getDaecher() As DaecherListe
+        Return Daecherliste
+    End Function
+
+    Public ReadOnly Property Stuecklisten() As Galnelio.Stueckliste.BillOfMaterialsListe
+        Get
+            Return StueckListe
+        End Get
+    End Property
+
+    Public Function getStueckliste() As Galnelio.Stueckliste.BillOfMaterialsListe
+        Return StueckListe
+    End Function
+
+    ''' <summary>Die Stückliste des Projekts über Dach und Feld (-1: alle), wie getGesamteStueckliste.</summary>
+    Public Function GetBillOfMaterials(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As Galnelio.Stueckliste.BillOfMaterials
+        Return getGesamteStueckliste(p_DachID, p_FeldID, p_NeuBerechnen)
+    End Function
+
+#End Region
+
+#Region "Werte der Projektdatei"
+
+    ''' <summary>Neigung und Ausrichtung des Dachs, wie ReadXml sie aus der Projektdatei liest.</summary>
+    Public Property Dachneigung_Grad As Decimal
+    Public Property Dachausrichtung_Grad As Decimal
+
+    ''' <summary>
+    ''' Berechnungsdaten, die WriteXml mitschreibt, wenn sie gesetzt sind (jede schreibt sich selbst).
+    ''' </summary>
+    Public Property Wetterdaten As System.Xml.Serialization.IXmlSerializable
+    Public Property WetterdatenSynthese As System.Xml.Serialization.IXmlSerializable
+    Public Property Lastberechnung As System.Xml.Serialization.IXmlSerializable
+    Public Property Statik As System.Xml.Serialization.IXmlSerializable
+    Public Property Auflastberechnung As System.Xml.Serialization.IXmlSerializable
+    Public Property Lastprofil As System.Xml.Serialization.IXmlSerializable
+    Public Property LastprofilSpeicher As System.Xml.Serialization.IXmlSerializable
+
+    ''' <summary>Die Windlastzone, die Geländehöhe und die Schneelast, wie WriteXml sie schreibt.</summary>
+    Public ReadOnly Property Windzone() As Galnelio.Standort.Typ.Windlastzone
+        Get
+            Return Windlastzone
+        End Get
+    End Property
+
+    Public ReadOnly Property Gelaendehoehe() As Decimal
+        Get
+            Return getHNN_m()
+        End Get
+    End Property
+
+    Public ReadOnly Property Schneelast_kN() As Decimal
+        Get
+            Return SchneelastAmBoden_Manuell
+        End Get
+    End Property
+
+#End Region
+
+End Class
