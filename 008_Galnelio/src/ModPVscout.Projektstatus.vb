@@ -16,4 +16,18 @@ Partial Public Module ModPVscout
         Return istProjektGeoeffnet()
     End Function
 
+    ''' <summary>
+    ''' Das Hauptdach des geöffneten Projekts: das erste Dach seiner Dachliste (die kleinste ID);
+    ''' Nothing ohne Projekt oder Dach.
+    ''' </summary>
+    Public Function getHauptdach() As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        If g_projekt Is Nothing OrElse g_projekt.Daecherliste.Count = 0 Then Return Nothing
+        Return g_projekt.Daecherliste.getDachzeichnung(g_projekt.Daecherliste.getErsteDachID())
+    End Function
+
+    ''' <summary>Der Ordner der Standortdaten (mit Trennzeichen), in dem getKlartextStream sucht.</summary>
+    Public Function getDatenbankVerzeichnis() As String
+        Return Galnelio.StandortListe.PfadStandorteInklSlash
+    End Function
+
 End Module

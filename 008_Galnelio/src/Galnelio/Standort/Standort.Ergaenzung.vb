@@ -159,6 +159,19 @@ Namespace Galnelio.Standort
             End Get
         End Property
 
+        ''' <summary>Die ID und der Dateiname, unter denen getKlartextStream den Datensatz des Standorts findet.</summary>
+        Public ReadOnly Property Datenbank() As String
+            Get
+                Return IDKomplett
+            End Get
+        End Property
+
+        Public ReadOnly Property Datensatz() As String
+            Get
+                Return Filename
+            End Get
+        End Property
+
         ''' <summary>Die Auslegungsverhältnisse für Azimut und Neigung (die Aufrufer nennen den Azimut zuerst).</summary>
         Public Function getMinAuslegungsverhaeltnis(ByVal p_KlartextFileR As StreamReader, ByVal p_Azimut As Integer, ByVal p_Neigung As Integer) As Single
             Return getMinAuslegungsverhaeltnis_prozent(p_KlartextFileR, p_Neigung, p_Azimut)

@@ -43,5 +43,11 @@ Public Class StandortStream
             m_filename = p_filename
         End If
     End Sub
+
+    ''' <summary>Der Datensatz als Stream, für einen eigenen StreamReader des Lesers.</summary>
+    Public Shared Widening Operator CType(ByVal p_StandortStream As StandortStream) As IO.Stream
+        If p_StandortStream Is Nothing OrElse p_StandortStream.Stream Is Nothing Then Return Nothing
+        Return p_StandortStream.Stream.BaseStream
+    End Operator
 End Class
 End Namespace
