@@ -7,4 +7,15 @@ Public Enum VerlaengerungsMoeglichkeiten
     UNBESTIMMT
     VORNE
     HINTEN
+    nichtPrüfen
+    links
+    rechts
+    Moeglich
+    Moeglich_aber_unkritischerFall
+    NichtMoeglich
+    NichtMoeglichAberNaechsterCheck
+    Nein
+    Nach_Links
+    Nach_Rechts
+    Nach_Links_und_Rechts
 End Enum

@@ -19,6 +19,52 @@ Namespace Galnelio.Datentypen
         Public Property Beschreibung_it_IT As String = String.Empty
         Public Property Beschreibung_pl_PL As String = String.Empty
 
+        ''' <summary>
+        ''' The names the GarleRen module import (ModDatenbankGarleRen.5) reads and writes the texts
+        ''' under; Dutch has only this name.
+        ''' </summary>
+        <XmlIgnore> Public Property Text_DE As String
+            Get
+                Return Beschreibung_de_DE
+            End Get
+            Set(ByVal value As String)
+                Beschreibung_de_DE = value
+            End Set
+        End Property
+        <XmlIgnore> Public Property Text_EN As String
+            Get
+                Return Beschreibung_en_GB
+            End Get
+            Set(ByVal value As String)
+                Beschreibung_en_GB = value
+            End Set
+        End Property
+        <XmlIgnore> Public Property Text_ES As String
+            Get
+                Return Beschreibung_es_ES
+            End Get
+            Set(ByVal value As String)
+                Beschreibung_es_ES = value
+            End Set
+        End Property
+        <XmlIgnore> Public Property Text_FR As String
+            Get
+                Return Beschreibung_fr_FR
+            End Get
+            Set(ByVal value As String)
+                Beschreibung_fr_FR = value
+            End Set
+        End Property
+        <XmlIgnore> Public Property Text_IT As String
+            Get
+                Return Beschreibung_it_IT
+            End Get
+            Set(ByVal value As String)
+                Beschreibung_it_IT = value
+            End Set
+        End Property
+        Public Property Text_NL As String = String.Empty
+
         Public Sub New()
         End Sub
 
