@@ -41,10 +41,10 @@ Partial Module GestellsystemFunktionen
                         ' from 0 to 100 and a new one from 80 to 150 become one rail from 0 to
                         ' 150. Later rails are compared against this enlarged rail, so a chain of
                         ' overlapping rails merges into one.
-                        p_neueSchiene.Location = New PointF(schiene.Left_cm, Min(schiene.Top_cm, p_neueSchiene.Top_cm))
+                        p_neueSchiene.positionInCM = New PointF(schiene.Left_cm, Min(schiene.Top_cm, p_neueSchiene.Top_cm))
                         ' The width comes from the existing rail. The height is the distance from
                         ' the smaller top to the larger bottom.
-                        p_neueSchiene.Size = New SizeF(schiene.Size.Width, Abs(Min(schiene.Top_cm, p_neueSchiene.Top_cm) - Max(schiene.Bottom_cm, p_neueSchiene.Bottom_cm)))
+                        p_neueSchiene.RailSize = New SizeF(schiene.RailSize.Width, Abs(Min(schiene.Top_cm, p_neueSchiene.Top_cm) - Max(schiene.Bottom_cm, p_neueSchiene.Bottom_cm)))
                     End If
                 End If
             Else
@@ -54,8 +54,8 @@ Partial Module GestellsystemFunktionen
                             between(p_neueSchiene.Left_cm, p_neueSchiene.Right_cm, schiene.Left_cm) Then
                         '--> anpassen
                         listeSchienenDieUeberlappungImGestell.Add(schiene)
-                        p_neueSchiene.Location = New PointF(Min(schiene.Left_cm, p_neueSchiene.Left_cm), schiene.Top_cm)
-                        p_neueSchiene.Size = New SizeF(Abs(Min(schiene.Left_cm, p_neueSchiene.Left_cm) - Max(schiene.Right_cm, p_neueSchiene.Right_cm)), schiene.Size.Height)
+                        p_neueSchiene.positionInCM = New PointF(Min(schiene.Left_cm, p_neueSchiene.Left_cm), schiene.Top_cm)
+                        p_neueSchiene.RailSize = New SizeF(Abs(Min(schiene.Left_cm, p_neueSchiene.Left_cm) - Max(schiene.Right_cm, p_neueSchiene.Right_cm)), schiene.RailSize.Height)
                     End If
                 End If
             End If
@@ -71,7 +71,7 @@ Partial Module GestellsystemFunktionen
             index = r_Schienen.Count - 1
             Do While index >= 0
                 If r_Schienen(index).ref_Verbindung = grTr.ref_Verbindung AndAlso
-                    r_Schienen(index).Size = grTr.Size Then
+                    r_Schienen(index).RailSize = grTr.RailSize Then
                     r_Schienen.RemoveAt(index)
                     Exit Do
                 End If

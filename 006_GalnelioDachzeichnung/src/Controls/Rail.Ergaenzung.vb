@@ -53,6 +53,20 @@ Partial Class Rail
         End Set
     End Property
 
+    ''' <summary>
+    ''' The connection a rail was joined through; GestellsystemFunktionen matches merged rails by it
+    ''' and their size. Nothing until a connection is set.
+    ''' </summary>
+    Public Property ref_Verbindung As Object
+
+    ''' <summary>
+    ''' Whether a point (cm on the roof) lies on the rail: within its span, edges included.
+    ''' </summary>
+    Public Function IsPointInLine(ByVal p_Punkt_cm As PointF) As Boolean
+        Return p_Punkt_cm.X >= Me.Left_cm AndAlso p_Punkt_cm.X <= Me.Right_cm AndAlso
+               p_Punkt_cm.Y >= Me.Top_cm AndAlso p_Punkt_cm.Y <= Me.Bottom_cm
+    End Function
+
 End Class
 
 End Namespace
