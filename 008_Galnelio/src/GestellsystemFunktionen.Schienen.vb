@@ -206,4 +206,180 @@ Partial Module GestellsystemFunktionen
         End Using
     End Function
 
+    ''' <summary>
+    ''' Sets the module-carrier rails of a clamp system: two rails per module row (rails across,
+    ''' schienenrichtung_quer) or per module column, each inset from the row's (column's) edges by
+    ''' p_SchienenEinrueckungProzent of its height (width) and running past its ends by one end-clamp
+    ''' distance plus the tolerance, centred on it. Pieces on one line are joined
+    ''' (Strecke.bildeStrecken) into one rail each. Inputs in mm, rails in cm.
+    ''' Example: a row 3400 mm long and 1000 mm high at key 0, 0.05 m end clamp, 0.02 m tolerance,
+    ''' 25 %: rails at 250 and 750 mm, 3520 mm long, i.e. 25 and 75 cm, 352 cm.
+    ''' </summary>
+    Public Sub setzeSchienenMontageSchiene(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                           ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte)),
+                                           ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulReihe)),
+                                           ByVal EndklemmAbstand_m As Decimal,
+                                           ByVal Schienenbreite_m As Decimal,
+                                           ByVal skalierungsFaktor As Single,
+                                           ByVal RoofElemente As Object,
+                                           ByVal schienenrichtung_quer As Boolean,
+                                           ByVal p_toleranz_m As Decimal,
+                                           ByVal p_SchienenEinrueckungProzent As Double)
+        Dim zugabe_mm As Double = Convert.ToDouble((2 * EndklemmAbstand_m + p_toleranz_m) * 1000)
+        Dim linien As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
+
+        If schienenrichtung_quer Then
+            For Each eintrag In ModulReihenVonOben
+                For Each reihe As Galnelio.Dachzeichnung.Controls.ModulReihe In eintrag.Value
+                    Dim laenge_mm As Double = reihe.Laenge_mm + zugabe_mm
+                    Dim links_mm As Double = (reihe.X_Links_mm + reihe.X_Rechts_mm) / 2 - laenge_mm / 2
+                    Dim einrueckung_mm As Double = reihe.Hoehe_mm * p_SchienenEinrueckungProzent / 100
+                    fuegeStreckeHinzu(linien, eintrag.Key + einrueckung_mm, New Galnelio.Dachzeichnung.Strecke(links_mm, links_mm + laenge_mm))
+                    fuegeStreckeHinzu(linien, eintrag.Key + reihe.Hoehe_mm - einrueckung_mm, New Galnelio.Dachzeichnung.Strecke(links_mm, links_mm + laenge_mm))
+                Next
+            Next
+        Else
+            For Each eintrag In ModulSpaltenVonLinks
+                For Each spalte As Galnelio.Dachzeichnung.Controls.ModulSpalte In eintrag.Value
+                    Dim laenge_mm As Double = spalte.Laenge_mm + zugabe_mm
+                    Dim oben_mm As Double = (spalte.Y_Oben_mm + spalte.Y_Unten_mm) / 2 - laenge_mm / 2
+                    Dim einrueckung_mm As Double = spalte.ElementBreite_mm * p_SchienenEinrueckungProzent / 100
+                    fuegeStreckeHinzu(linien, eintrag.Key + einrueckung_mm, New Galnelio.Dachzeichnung.Strecke(oben_mm, oben_mm + laenge_mm))
+                    fuegeStreckeHinzu(linien, eintrag.Key + spalte.ElementBreite_mm - einrueckung_mm, New Galnelio.Dachzeichnung.Strecke(oben_mm, oben_mm + laenge_mm))
+                Next
+            Next
+        End If
+
+        Dim breite_cm As Single = Convert.ToSingle(Schienenbreite_m * 100)
+        For Each linie In linien
+            For Each abschnitt As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
+                Dim position As PointF
+                Dim groesse As SizeF
+                If schienenrichtung_quer Then
+                    position = New PointF(CSng(abschnitt.Start / 10), CSng(linie.Key / 10))
+                    groesse = New SizeF(CSng(abschnitt.Laenge / 10), breite_cm)
+                Else
+                    position = New PointF(CSng(linie.Key / 10), CSng(abschnitt.Start / 10))
+                    groesse = New SizeF(breite_cm, CSng(abschnitt.Laenge / 10))
+                End If
+                Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(position, skalierungsFaktor, DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), groesse, New List(Of Integer), Galnelio.Dachzeichnung.enumArtDerSchiene.Montageschiene)
+                schiene.Selected = True
+                Schienen.Add(schiene)
+            Next
+        Next
+    End Sub
+
+    Private Sub fuegeStreckeHinzu(ByVal r_Linien As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)), ByVal p_Position_mm As Double, ByVal p_Strecke As Galnelio.Dachzeichnung.Strecke)
+        If Not r_Linien.ContainsKey(p_Position_mm) Then r_Linien.Add(p_Position_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
+        r_Linien(p_Position_mm).Add(p_Strecke)
+    End Sub
+
+    ''' <summary>
+    ''' Sets the base rails of a two-layer system freely, across the structure members (horizontal
+    ''' rails over vertical members and the other way round), over the module field: as many rails
+    ''' as keep them no further apart than p_MaxAbstand_m, at least p_MinAnzahl, with the outer ones
+    ''' p_Kragarm_m in from the field's edges (a single rail runs along the middle). Each spans the
+    ''' field along its length plus p_Zugabe_cm at both ends and is p_Schienenbreite_m wide.
+    ''' Example: field 340 cm high, 0.3 m cantilever, 1.2 m allowed: (340 - 60) / 120 gives 3 gaps,
+    ''' 4 rails at 30, 123.3, 216.7 and 310 cm below the field's top.
+    ''' </summary>
+    Public Sub setzeGrundSchienenFrei(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                      ByVal PvModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul),
+                                      ByVal DachKonstruktionen As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion),
+                                      ByVal MaximaleBreite_m As Double,
+                                      ByVal MaximaleHoehe_m As Double,
+                                      ByVal p_MaxAbstand_m As Double,
+                                      ByVal p_Kragarm_m As Double,
+                                      ByVal GeneratorFlaeche_m2 As Double,
+                                      ByVal HakenProQm As Double,
+                                      ByVal p_Schienenbreite_m As Double,
+                                      ByVal Links_m As Double,
+                                      ByVal Oben_m As Double,
+                                      ByVal BreiteDK_m As Double,
+                                      ByVal Skalierungsfaktor As Single,
+                                      ByVal RoofElemente As Object,
+                                      ByVal DachKonstruktionenAusrichtungVertikal As Boolean,
+                                      ByVal ModulausrichtungHochkant As Boolean,
+                                      ByVal p_MinAnzahl As Integer,
+                                      ByVal p_Zugabe_cm As Double)
+        If PvModule Is Nothing OrElse PvModule.Count = 0 Then Return
+
+        Dim links_cm As Double = PvModule.Min(Function(m) m.Left_cm)
+        Dim rechts_cm As Double = PvModule.Max(Function(m) m.Right_cm)
+        Dim oben_cm As Double = PvModule.Min(Function(m) m.Top_cm)
+        Dim unten_cm As Double = PvModule.Max(Function(m) m.Bottom_cm)
+        Dim schienenbreite_cm As Single = CSng(p_Schienenbreite_m * 100)
+
+        Dim quer_cm As Double = If(DachKonstruktionenAusrichtungVertikal, unten_cm - oben_cm, rechts_cm - links_cm)
+        Dim kragarm_cm As Double = Math.Min(p_Kragarm_m * 100, quer_cm / 2)
+        Dim innen_cm As Double = quer_cm - 2 * kragarm_cm
+        Dim anzahl As Integer = 1
+        If innen_cm > 0 Then anzahl = If(p_MaxAbstand_m > 0, CInt(Math.Ceiling(innen_cm / (p_MaxAbstand_m * 100))), 1) + 1
+        anzahl = Math.Max(anzahl, Math.Max(1, p_MinAnzahl))
+
+        For i As Integer = 0 To anzahl - 1
+            Dim mitte_cm As Double = If(anzahl = 1, quer_cm / 2, kragarm_cm + innen_cm * i / (anzahl - 1))
+            Dim position As PointF
+            Dim groesse As SizeF
+            If DachKonstruktionenAusrichtungVertikal Then
+                position = New PointF(CSng(links_cm - p_Zugabe_cm), CSng(oben_cm + mitte_cm - schienenbreite_cm / 2))
+                groesse = New SizeF(CSng(rechts_cm - links_cm + 2 * p_Zugabe_cm), schienenbreite_cm)
+            Else
+                position = New PointF(CSng(links_cm + mitte_cm - schienenbreite_cm / 2), CSng(oben_cm - p_Zugabe_cm))
+                groesse = New SizeF(schienenbreite_cm, CSng(unten_cm - oben_cm + 2 * p_Zugabe_cm))
+            End If
+            Schienen.Add(New Galnelio.Dachzeichnung.Controls.Rail(position, Skalierungsfaktor, DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), groesse, New List(Of Integer), Galnelio.Dachzeichnung.enumArtDerSchiene.Grundschiene))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets fixing points freely along base rails that lie on the structure members: on each rail's
+    ''' centre line, the outer ones p_Kragarm_m in from its ends, as many as keep them no further
+    ''' apart than p_MaxAbstand_m and give the rail at least its share of the points the field needs
+    ''' (HakenProQm times GeneratorFlaeche_m2, spread evenly over the rails). A rail shorter than
+    ''' twice the cantilever gets one point in its middle. The points are added unselected; the
+    ''' callers select them afterwards.
+    ''' Example: one rail 400 cm long, 0.3 m cantilever, 1.2 m allowed, 2 per m² on 2 m²: (400 - 60)
+    ''' / 120 gives 3 gaps, 4 points at 30, 143.3, 256.7 and 370 cm along the rail.
+    ''' </summary>
+    Public Sub setzeBefestigungspunkteFreiAufDk(ByRef BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint),
+                                                ByVal GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                                ByVal RoofElemente As Object,
+                                                ByVal DachKonstruktionenAusrichtungVertikal As Boolean,
+                                                ByVal BreiteDK_cm As Double,
+                                                ByVal p_Kragarm_m As Double,
+                                                ByVal HakenProQm As Double,
+                                                ByVal p_MaxAbstand_m As Double,
+                                                ByVal GeneratorFlaeche_m2 As Double,
+                                                ByVal BreiteRandbereichVertikal_m As Double,
+                                                ByVal HoeheRandbereichHorizontal_m As Double)
+        If GrundSchienen Is Nothing OrElse GrundSchienen.Count = 0 Then Return
+        Dim dach As Galnelio.Dachzeichnung.RoofElemente = DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente)
+        Dim anteil As Integer = CInt(Math.Ceiling(HakenProQm * GeneratorFlaeche_m2 / GrundSchienen.Count))
+
+        For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In GrundSchienen
+            Dim horizontal As Boolean = schiene.istHorizontal()
+            Dim start_cm As Double = If(horizontal, schiene.Left_cm, schiene.Top_cm)
+            Dim laenge_cm As Double = If(horizontal, schiene.Right_cm - schiene.Left_cm, schiene.Bottom_cm - schiene.Top_cm)
+            Dim mitteQuer_cm As Double = If(horizontal, (schiene.Top_cm + schiene.Bottom_cm) / 2, (schiene.Left_cm + schiene.Right_cm) / 2)
+            Dim kragarm_cm As Double = Math.Min(p_Kragarm_m * 100, laenge_cm / 2)
+            Dim innen_cm As Double = laenge_cm - 2 * kragarm_cm
+            Dim anzahl As Integer = 1
+            If innen_cm > 0 Then
+                anzahl = If(p_MaxAbstand_m > 0, CInt(Math.Ceiling(innen_cm / (p_MaxAbstand_m * 100))), 1) + 1
+                anzahl = Math.Max(anzahl, anteil)
+            End If
+
+            For i As Integer = 0 To anzahl - 1
+                Dim entlang_cm As Double = start_cm + If(anzahl = 1, laenge_cm / 2, kragarm_cm + innen_cm * i / (anzahl - 1))
+                Dim x_cm As Double = If(horizontal, entlang_cm, mitteQuer_cm)
+                Dim y_cm As Double = If(horizontal, mitteQuer_cm, entlang_cm)
+                Dim punkt As New Galnelio.Dachzeichnung.Controls.RafterPoint(New PointF(CSng(x_cm - c_BefestigungspunktGroesse_cm / 2), CSng(y_cm - c_BefestigungspunktGroesse_cm / 2)),
+                                                                               dach.GetFactor(), dach, -1, c_BefestigungspunktGroesse_cm)
+                punkt.Selected = False
+                BefestigungsPunkte.Add(punkt)
+            Next
+        Next
+    End Sub
+
 End Module
