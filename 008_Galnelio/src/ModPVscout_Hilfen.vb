@@ -1,0 +1,150 @@
+' Small helpers that the partials of ModPVscout from 41 on call and that are declared nowhere: attaching and
+' detaching a form's event handlers by their delegate type, calling a handed-over callback, the status
+' monitor messages, file-name parts, the active roof and the module temperatures of the project.
+Partial Public Module ModPVscout
+
+#Region "Ereignisse und Rückruffunktionen"
+
+    ''' <summary>
+    ''' Attaches p_Handler to every event of p_Objekt whose handler type is the delegate's type.
+    ''' </summary>
+    Private Sub addHdl(ByVal p_Objekt As Object, ByVal p_Handler As [Delegate])
+        If p_Objekt Is Nothing OrElse p_Handler Is Nothing Then Return
+        For Each ereignis As Reflection.EventInfo In p_Objekt.GetType().GetEvents()
+            If ereignis.EventHandlerType Is p_Handler.GetType() Then ereignis.AddEventHandler(p_Objekt, p_Handler)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Detaches p_Handler from every event of p_Objekt whose handler type is the delegate's type.
+    ''' </summary>
+    Private Sub remHdl(ByVal p_Objekt As Object, ByVal p_Handler As [Delegate])
+        If p_Objekt Is Nothing OrElse p_Handler Is Nothing Then Return
+        For Each ereignis As Reflection.EventInfo In p_Objekt.GetType().GetEvents()
+            If ereignis.EventHandlerType Is p_Handler.GetType() Then ereignis.RemoveEventHandler(p_Objekt, p_Handler)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Calls the callback a screen handed over (a delegate) with the given arguments.
+    ''' </summary>
+    Private Function execute(ByVal p_Funktion As Object, ByVal ParamArray p_Argumente() As Object) As Object
+        Return DirectCast(p_Funktion, [Delegate]).DynamicInvoke(p_Argumente)
+    End Function
+
+#End Region
+
+#Region "Statusmonitor"
+
+    ''' <summary>
+    ''' The sender of status monitor messages: the main window, whose status monitor shows them.
+    ''' </summary>
+    Private Function up() As Object
+        Return g_dlgMain
+    End Function
+
+    ''' <summary>
+    ''' A status monitor entry for a message, in the standard colour and always shown.
+    ''' </summary>
+    Private Function maMsg(ByVal p_Message As Galnelio.Controls.StatusMonitor.Message) As Galnelio.Controls.StatusMonitor.Objekt
+        Return New Galnelio.Controls.StatusMonitor.Objekt(p_Message, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
+    End Function
+
+    Private Sub addMsg(ByVal p_Sender As Object, ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(p_Sender, p_Objekt)
+    End Sub
+
+    Private Sub remMsg(ByVal p_Sender As Object, ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Objekt)
+    End Sub
+
+    ''' <summary>
+    ''' Access to the main window's status monitor: entries are added and removed through its
+    ''' events, and aktualisieren lays the display out again.
+    ''' </summary>
+    Private Class StatusMonitorZugang
+        Public Sub addObjekt(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(g_dlgMain, p_Objekt)
+        End Sub
+
+        Public Sub removeObjekt(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(g_dlgMain, p_Objekt)
+        End Sub
+
+        ''' <summary>
+        ''' Lays the display out again at once; p_Verzoegerung_ms is the longest the caller lets it
+        ''' wait.
+        ''' </summary>
+        Public Sub aktualisieren(ByVal p_Verzoegerung_ms As Integer)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(g_dlgMain, Nothing)
+        End Sub
+    End Class
+
+    Private ReadOnly m_StatusMonitorZugang As New StatusMonitorZugang
+
+    Private Function getStatusMonitor() As StatusMonitorZugang
+        Return m_StatusMonitorZugang
+    End Function
+
+    ''' <summary>
+    ''' The delay of a status refresh in milliseconds, as the caller names it.
+    ''' </summary>
+    Private Function getVerzoegerung(ByVal p_Verzoegerung_ms As Integer) As Integer
+        Return p_Verzoegerung_ms
+    End Function
+
+#End Region
+
+#Region "Dateinamen"
+
+    ''' <summary>The file name of a path, with its extension.</summary>
+    Private Function getDateiname(ByVal p_Pfad As String) As String
+        Return IO.Path.GetFileName(p_Pfad)
+    End Function
+
+    ''' <summary>A file name without its extension.</summary>
+    Private Function getOhneEndung(ByVal p_Dateiname As String) As String
+        Return IO.Path.GetFileNameWithoutExtension(p_Dateiname)
+    End Function
+
+#End Region
+
+#Region "Dach und Temperaturen"
+
+    ''' <summary>The roof drawing selected in the project (getAktuellesDach).</summary>
+    Public Function getAktiveDachzeichnung() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Return getAktuellesDach()
+    End Function
+
+    ''' <summary>A roof of the project by its number, Nothing if there is none.</summary>
+    Private Function sucheDach(ByVal p_DachID As Integer) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return Nothing
+        Return g_projekt.Daecherliste.getDachzeichnung(p_DachID)
+    End Function
+
+    ''' <summary>The highest module temperature of the project (°C), for the module currents.</summary>
+    Private Function getTemperaturMax() As Decimal
+        Return g_projekt.MaxModulTemperatur
+    End Function
+
+    ''' <summary>The lowest module temperature of the project (°C), for the open-circuit voltage.</summary>
+    Private Function getTemperaturMin() As Decimal
+        Return g_projekt.MinModulTemperaturUoc
+    End Function
+
+    ''' <summary>The standard test temperature of modules: 25 °C.</summary>
+    Private Function getTemperaturStandard() As Decimal
+        Return 25D
+    End Function
+
+#End Region
+
+    ''' <summary>
+    ''' One argument: the value as text, "" for Nothing (the two-argument form turns article numbers).
+    ''' </summary>
+    Public Function CStrNull(ByVal p_Wert As Object) As String
+        If p_Wert Is Nothing OrElse IsDBNull(p_Wert) Then Return ""
+        Return CStr(p_Wert)
+    End Function
+
+End Module
