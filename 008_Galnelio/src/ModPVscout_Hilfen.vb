@@ -147,4 +147,54 @@ Partial Public Module ModPVscout
         Return CStr(p_Wert)
     End Function
 
+
+#Region "Texte"
+
+    ''' <summary>The text of a text key in the set language.</summary>
+    Private Function getLangText(ByVal p_TextKey As String) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    ''' <summary>The text of a text number in the set language.</summary>
+    Private Function getLangTextById(ByVal p_TextNr As Integer) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextNr)
+    End Function
+
+    ''' <summary>The text of a text key in the set language (as getLangText).</summary>
+    Private Function getUebersetzung(ByVal p_TextKey As String) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    ''' <summary>The hint text with the given number, in the set language.</summary>
+    Private Function getHinweisText(ByVal p_TextNr As Integer) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextNr)
+    End Function
+
+    ''' <summary>
+    ''' A text for one cell of a CSV line: line breaks and tabs become spaces, and it is trimmed.
+    ''' </summary>
+    Private Function bereinigeText(ByVal p_Text As String) As String
+        If p_Text Is Nothing Then Return ""
+        Return p_Text.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " ").Trim()
+    End Function
+
+    ''' <summary>
+    ''' A value for one cell of a CSV line, in double quotes (quotes inside doubled), so that a
+    ''' separator in it does not split the cell. Example: 2,5 m gives "2,5 m".
+    ''' </summary>
+    Private Function maskiereWert(ByVal p_Wert As String) As String
+        Return """" & If(p_Wert, "").Replace("""", """""") & """"
+    End Function
+
+    ''' <summary>
+    ''' Shows an error that the program goes on after as a warning, with its message.
+    ''' </summary>
+    Private Sub showWarningAdvanced(ByVal p_Fehler As Exception)
+        If p_Fehler Is Nothing Then Return
+        Trace.WriteLine(p_Fehler.ToString())
+        Windows.Forms.MessageBox.Show(p_Fehler.Message, Windows.Forms.Application.ProductName, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
+    End Sub
+
+#End Region
+
 End Module
