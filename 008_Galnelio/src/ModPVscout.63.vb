@@ -191,17 +191,17 @@ Partial Public Module ModPVscout
     End Function
 
     Private Function erzeugeFarbTabelle(ByVal p_anzahlFarben As Integer) As List(Of Color)
-        Dim lz_maxRed As Decimal = Math.Pow(p_anzahlFarben, 1 / 3)
+        Dim lz_maxRed As Decimal = System.Math.Pow(p_anzahlFarben, 1 / 3)
         Dim lz_r As Decimal = 0
         Dim lz_g As Decimal = 0
         Dim lz_b As Decimal = 0
         Dim lor_farben As List(Of Color) = New List(Of Color)
 
-        If Math.Ceiling(lz_maxRed) * Math.Pow(Math.Floor(lz_maxRed), 3) >= p_anzahlFarben Then
+        If Math.Ceiling(lz_maxRed) * System.Math.Pow(Math.Floor(lz_maxRed), 3) >= p_anzahlFarben Then
             lz_r = Math.Ceiling(lz_maxRed)
             lz_g = Math.Floor(lz_maxRed)
             lz_b = Math.Floor(lz_maxRed)
-        ElseIf Math.Pow(Math.Ceiling(lz_maxRed), 3) * Math.Floor(lz_maxRed) >= p_anzahlFarben Then
+        ElseIf System.Math.Pow(Math.Ceiling(lz_maxRed), 3) * Math.Floor(lz_maxRed) >= p_anzahlFarben Then
             lz_r = Math.Ceiling(lz_maxRed)
             lz_g = Math.Ceiling(lz_maxRed)
             lz_b = Math.Floor(lz_maxRed)
@@ -286,7 +286,7 @@ Partial Public Module ModPVscout
 
     Public Sub VerschluessleUndComprimmieEineDatei(Of serializeType)(ByVal p_pathAndFileNameSource As String, ByVal p_pathAndFileNameDestination As String, ByVal p_encoding As Encoding)
         If Not System.IO.File.Exists(p_pathAndFileNameSource) Then
-            Throw New IO.FileNotFoundException
+            Throw New System.IO.FileNotFoundException
         End If
         Dim lz_bytes() As Byte = Serialisation(Of serializeType).GetBytesFromFile(p_pathAndFileNameSource)
         Dim lsw_sw As StreamWriter

@@ -197,4 +197,27 @@ Partial Public Module ModPVscout
 
 #End Region
 
+    ''' <summary>The text of a text key in the set language (names of copies and the like).</summary>
+    Private Function Localize(ByVal p_TextKey As String) As String
+        Return PVscout.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    ''' <summary>Manufacturer name part of the module distributors of that maker (upper MPP check).</summary>
+    Private Const cStr_Sputnik As String = "Sputnik"
+
+    ''' <summary>The roof to select after one was removed: the first of the list, -1 if it is empty.</summary>
+    Private Function ermittleDachID(ByVal p_Daecher As DaecherListe) As Integer
+        Return p_Daecher.getErsteDachID()
+    End Function
+
+    ''' <summary>The number of a new roof, from the roof number counter (getNextID).</summary>
+    Private Function getneueNummer() As Integer
+        Return getNextID()
+    End Function
+
+    ''' <summary>Selects the roof with the given number.</summary>
+    Private Sub waehleDach(ByVal p_DachID As Integer)
+        setzeSelektiertesDachID(p_DachID)
+    End Sub
+
 End Module
