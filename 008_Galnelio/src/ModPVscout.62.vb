@@ -49,12 +49,12 @@ Partial Module ModPVscout
         ' items are created, removed or appended.
         g_projekt.setAnzahlUV(p_AnzahlUV)
 
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem Is Nothing Then
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem Is Nothing Then
             ' Zero sub-distributions and no list yet means nothing to build; this returns without
             ' calling func.
             If p_AnzahlUV = 0 Then Return
 
-            CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem = New List(Of ItemUnterverteilung)
+            g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem = New List(Of ItemUnterverteilung)
 
             For i = 0 To p_AnzahlUV - 1
                 'neue Unterverteilung hinzufügen
@@ -63,15 +63,15 @@ Partial Module ModPVscout
             Next
 
             ' On first creation every inverter is assigned to sub-distribution 0.
-            For l = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem.Count - 1
+            For l = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                 g_projekt.getWechselrichterItemByID(l).setAnschlussUVID_SolarCheck(0)
             Next
 
             'loop through all UV
-            For k = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem.Count - 1
+            For k = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
                 ' Only in this branch do material and laying method get applied to the new items;
                 ' appended items keep their defaults.
-                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
+                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
 
                 'kabelmaterial der Unterverteilung zuordnen
                 If p_Kabelmaterial IsNot Nothing Then
@@ -95,20 +95,20 @@ Partial Module ModPVscout
                 ' Inverters that pointed at a removed sub-distribution are moved to
                 ' sub-distribution 0, which still exists because p_AnzahlUV > 0.
                 For m = Zaehler - 1 To p_AnzahlUV Step -1
-                    For o = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem.Count - 1
+                    For o = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                         If g_projekt.getWechselrichterItemByID(o).getAnschlussUVID_SolarCheck <> m Then Continue For
                         g_projekt.getWechselrichterItemByID(o).setAnschlussUVID_SolarCheck(0)
                     Next
                 Next
             Else
-                For p = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem.Count - 1
+                For p = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                     ' With no sub-distributions left, -1 marks an inverter as unassigned.
                     g_projekt.getWechselrichterItemByID(p).setAnschlussUVID_SolarCheck(-1)
                 Next
 
                 ' The list is reset to Nothing so the next call with a count above zero rebuilds
                 ' it through the first branch.
-                CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem = Nothing
+                g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem = Nothing
             End If
         ElseIf Zaehler < p_AnzahlUV Then
             'mit diesem Wert Items auffüllen
@@ -117,7 +117,7 @@ Partial Module ModPVscout
                 w_ItemUnterverteilung = New ItemUnterverteilung
                 g_projekt.addUnterverteilung(w_ItemUnterverteilung)
 
-                For q = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem.Count - 1
+                For q = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                     ' An inverter may still hold an ID from an earlier, larger list; if it matches
                     ' a newly appended index it is moved back to 0.
                     If g_projekt.getWechselrichterItemByID(q).getAnschlussUVID_SolarCheck <> n Then Continue For
@@ -127,16 +127,16 @@ Partial Module ModPVscout
 
             ' Only appended items get the computed minimum cross-section; existing items keep the
             ' values already set on them.
-            For k = Zaehler To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem.Count - 1
-                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
+            For k = Zaehler To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
+                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
             Next
         End If
 
         ' Every drop is recomputed because inverter assignments may have changed in any branch
         ' above.
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem IsNot Nothing Then
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem IsNot Nothing Then
             'loop through all UV
-            For k = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem.Count - 1
+            For k = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
                 setSpannungsabfallUV(k)
             Next
         End If
@@ -146,7 +146,7 @@ Partial Module ModPVscout
 
     Public Sub g_dlgMain_Kabellaenge_AbUV_Changed(ByVal sender As Object, ByVal p_UnterverteilungID As Integer, ByVal p_Kabellaenge_m As Decimal, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
         If g_projekt Is Nothing Then Return
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
         If g_projekt.getUnterverteilungByID(p_UnterverteilungID) Is Nothing Then Return
         g_projekt.getUnterverteilungByID(p_UnterverteilungID).setKabellaenge_m(p_Kabellaenge_m)
         setSpannungsabfallUV(p_UnterverteilungID)
@@ -154,7 +154,7 @@ Partial Module ModPVscout
 
     Public Sub g_dlgMain_Kabelquerschnitt_AbUV_Changed(ByVal sender As Object, ByVal p_UnterverteilungID As Integer, ByVal p_Kabelquerschnitt_qmm As Decimal, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
         If g_projekt Is Nothing Then Return
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
         If g_projekt.getUnterverteilungByID(p_UnterverteilungID) Is Nothing Then Return
 
         ' The entered cross-section overwrites the computed minimum stored on the item.
@@ -180,8 +180,8 @@ Partial Module ModPVscout
 
     Public Sub g_dlgMain_SetWRaufUV(ByVal sender As Object, ByVal p_WechselrichterID As Integer, ByVal p_UnterverteilungID As Integer, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
         If g_projekt Is Nothing Then Return
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem Is Nothing Then Return
-        If CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem Is Nothing Then Return
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
         If g_projekt.getWechselrichterItemByID(p_WechselrichterID) Is Nothing Then Return
 
         ' Reassigning an inverter can affect both its old and its new sub-distribution, so all
@@ -189,7 +189,7 @@ Partial Module ModPVscout
         g_projekt.getWechselrichterItemByID(p_WechselrichterID).setAnschlussUVID_SolarCheck(p_UnterverteilungID)
 
         'Calc Spannungsabfall in Leitung -> UV Kabelwiderstand
-        For i As Integer = 0 To CType(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem.Count - 1
+        For i As Integer = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
             setSpannungsabfallUV(i)
         Next
 

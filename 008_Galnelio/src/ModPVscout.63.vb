@@ -37,7 +37,7 @@ Partial Public Module ModPVscout
 
     Public Sub g_dlgMain_SicherungArt_WR_Changed(ByVal sender As Object, p_WechselrichterID As Integer, ByVal p_SicherungArt As Galnelio.Typ.Sicherungstyp, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
         If g_projekt Is Nothing Then Exit Sub
-        If DirectCast(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem Is Nothing Then Exit Sub
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem Is Nothing Then Exit Sub
         If bisDatenLesen = True Then Exit Sub
         If NoEvents() Then Exit Sub
         If WechselrichterbySerialNo(g_projekt, p_WechselrichterID) Is Nothing Then Exit Sub
@@ -47,7 +47,7 @@ Partial Public Module ModPVscout
     Public Sub g_dlgMain_SicherungStufe_WR_Changed(ByVal sender As Object, p_WechselrichterID As Integer, ByVal p_SicherungStufe As Decimal, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
         If bisDatenLesen = True Then Exit Sub
         If g_projekt Is Nothing Then Exit Sub
-        If DirectCast(g_projekt, Galnelio.ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem Is Nothing Then Exit Sub
+        If g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem Is Nothing Then Exit Sub
         If NoEvents() Then Exit Sub
         If WechselrichterbySerialNo(g_projekt, p_WechselrichterID) Is Nothing Then Exit Sub
         SicherungStufeWR(WechselrichterbySerialNo(g_projekt, p_WechselrichterID)) = p_SicherungStufe

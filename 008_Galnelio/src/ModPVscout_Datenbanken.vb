@@ -21,7 +21,7 @@ Partial Public Module ModPVscout
 
         If liste Is Nothing Then Return Nothing
 
-        For Each artikel In liste
+        For Each artikel As Galnelio.DbPreise In liste
 
             If artikel.Artikelnummer = p_Artikelnummer Then
                 ' The first match wins, and the Clone result is returned rather than the list
@@ -49,7 +49,7 @@ Partial Public Module ModPVscout
 
         If liste Is Nothing Then Return Nothing
 
-        For Each artikel In liste
+        For Each artikel As Verfuegbarkeit In liste
 
             If artikel.Artikelnummer = p_Artikelnummer Then
                 Return CType(artikel.Clone(), Verfuegbarkeit)
