@@ -410,4 +410,95 @@ Partial Public Class FrmMain
 
 #End Region
 
+#Region "Namen, unter denen andere Teile das Hauptfenster rufen"
+
+    ''' <summary>Der Inhaltsbereich (AktuellesControl: die Maske, die dort gezeigt wird).</summary>
+    Public ReadOnly Property GeneratorBereich As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Der Inhaltsbereich (AktivesPanel: die Maske, die dort gezeigt wird).</summary>
+    Public ReadOnly Property Inhalt As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Die Maske, die im Inhaltsbereich gerade gezeigt wird.</summary>
+    Public ReadOnly Property AktivesModul As Object
+        Get
+            Return Me.navUserMainFrameUserContainer.SelectedElement
+        End Get
+    End Property
+
+    ''' <summary>Die Positionseingabe im Eigenschaftenbereich, wie Main_Fenster.</summary>
+    Public ReadOnly Property PVObjektPosition As Galnelio.Controls.PVObjektPosition
+        Get
+            Return Me.toolPvObjekt
+        End Get
+    End Property
+
+    ''' <summary>Das Menü der Dächer (Dachauswahl), in das die Dächer des Projekts eingetragen werden.</summary>
+    Public ReadOnly Property mnuLayoutDaecher As Galnelio.Controls.Menue.ToolStripTopMenuItemLanguage
+        Get
+            Return Me.miDachauswahl
+        End Get
+    End Property
+
+    ''' <summary>Besteht eine Verbindung ins Internet?</summary>
+    Public Shared Function CheckForInternetConnection() As Boolean
+        Return ModPVscout.IstInternetVerbindungVorhanden()
+    End Function
+
+    ''' <summary>Zeichnet das Fenster mit allen Bereichen neu.</summary>
+    Public Sub RefreshMeAndMyChilds()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>Die Modulauswahl (FrmAuswahlModul) meldet ein anderes PV-Modul, wie userAuswahlModultyp_IndexChanged.</summary>
+    Public Sub SelectionChanged(ByVal sender As Object, ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.userAuswahlModultyp_IndexChanged(sender, p_PVModul)
+    End Sub
+
+    ''' <summary>Die Modulauswahl übernimmt ihr PV-Modul, wie userAuswahlModultyp_Changed.</summary>
+    Public Sub UpdateSelectedModule(ByVal sender As Object, ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.userAuswahlModultyp_Changed(sender, p_PVModul)
+    End Sub
+
+    ''' <summary>Der Filter der Modulauswahl wird im Projekt gespeichert, wie userAuswahlModultyp_speicherPVModuleFilterInProjekt.</summary>
+    Public Sub EinstellungenSpeichern(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal p_liste As Galnelio.PVGenerator.FilterPVModulListe)
+        Me.userAuswahlModultyp_speicherPVModuleFilterInProjekt(sender, p_Filter, p_liste)
+    End Sub
+
+    ''' <summary>Der Filter der Modulauswahl wird aus dem Projekt geholt, wie userAuswahlModultyp_PVFilterWertAusProjektHolen.</summary>
+    Public Sub HoleWerteVonProjekt(ByVal sender As Object, ByVal aktuellerFilter As Galnelio.PVGenerator.FilterPVModule, ByVal p_func As GUI.PVGenerator.UserFilterPVModule.schreibeWerte)
+        Me.userAuswahlModultyp_PVFilterWertAusProjektHolen(sender, aktuellerFilter, p_func)
+    End Sub
+
+    ''' <summary>Das PV-Modul des Projekts wird in der Auswahl markiert, wie userAuswahlModultyp_SelektierePVModulAufGui.</summary>
+    Public Sub LoadModule(ByVal sender As Object, ByVal func As UserAuswahlModul.selektierePVModul)
+        Me.userAuswahlModultyp_SelektierePVModulAufGui(sender, func)
+    End Sub
+
+    Public Sub selektierePVModul(ByVal sender As Object, ByVal func As UserAuswahlModul.selektierePVModul)
+        Me.userAuswahlModultyp_SelektierePVModulAufGui(sender, func)
+    End Sub
+
+    Public Sub selektiereWerteVorfiltern(ByVal sender As Object, ByVal func As UserAuswahlModul.selektierePVModul)
+        Me.userAuswahlModultyp_SelektierePVModulAufGui(sender, func)
+    End Sub
+
+    ''' <summary>Die PV-Module werden in die Auswahl geschrieben, wie userAuswahlModultyp_WerteHolen.</summary>
+    Public Sub schreibeWerte(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As UserAuswahlModul.schreibeWerte)
+        Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, func)
+    End Sub
+
+    Public Sub schreibeWerteVorfiltern(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As UserAuswahlModul.schreibeWerte)
+        Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, func)
+    End Sub
+
+#End Region
+
 End Class

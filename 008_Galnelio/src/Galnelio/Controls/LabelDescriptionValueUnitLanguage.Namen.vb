@@ -112,6 +112,115 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolTipText As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property GroupingActive As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitWidth As Integer
+            Get
+                Return Me.WidthUnit
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitText As String
+            Get
+                Return Me.TextUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueTextAlign As System.Drawing.ContentAlignment
+            Get
+                Return Me.TextAlignmentValue
+            End Get
+            Set(ByVal value As System.Drawing.ContentAlignment)
+                Me.TextAlignmentValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Description As String
+            Get
+                Return Me.TextDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextID As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DefaultValue As String
+
+        ''' <summary>
+        ''' Das Feld des Werts, wie LabelValue.
+        ''' </summary>
+        Public ReadOnly Property valueLabel As Galnelio.Controls.LabelMaskedLanguage
+            Get
+                Return Me.labValue
+            End Get
+        End Property
+
+        Public ReadOnly Property unitLabel As LabelLanguage
+            Get
+                Return Me.labUnit
+            End Get
+        End Property
+
+        Public ReadOnly Property LabelUnit As LabelLanguage
+            Get
+                Return Me.labUnit
+            End Get
+        End Property
+
+        Public ReadOnly Property descriptionLabel As LabelLanguage
+            Get
+                Return Me.labDescription
+            End Get
+        End Property
+
+        Public ReadOnly Property LabelDesc As LabelLanguage
+            Get
+                Return Me.labDescription
+            End Get
+        End Property
+
+        Public Sub setDescription(ByVal p_text As String)
+            Me.TextDescription = p_text
+        End Sub
+
+        Public Sub setUnit(ByVal p_text As String)
+            Me.TextUnit = p_text
+        End Sub
+
+        ''' <summary>
+        ''' Schreibt den Wert in der Maske, die dafür mitkommt.
+        ''' </summary>
+        Public Sub setValue(ByVal p_value As Object, ByVal p_maske As Globals.Enums.Maske)
+            Me.Maske = p_maske
+            Me.Value = CStr(p_value)
+        End Sub
+
     End Class
 
 End Namespace

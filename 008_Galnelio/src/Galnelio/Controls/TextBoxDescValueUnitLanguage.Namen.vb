@@ -204,6 +204,171 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ActualHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AdjustedHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LineHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ControlHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AdditionalWidth As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NextControlOnEnter As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Mask As Globals.Enums.Maske
+            Get
+                Return Me.Maske
+            End Get
+            Set(ByVal value As Globals.Enums.Maske)
+                Me.Maske = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Format As Globals.Enums.Maske
+            Get
+                Return Me.Maske
+            End Get
+            Set(ByVal value As Globals.Enums.Maske)
+                Me.Maske = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Language As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property KeyValue As String
+            Get
+                Return Me.TextKeyValue
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property KeyUnique As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoSelect As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitText As String
+            Get
+                Return Me.TextUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescText As String
+            Get
+                Return Me.TextDesc
+            End Get
+            Set(ByVal value As String)
+                Me.TextDesc = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescWidth As Integer
+            Get
+                Return Me.WidthDesc
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthDesc = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DecimalPlaces As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoEllipsis As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PasswordCharacter As Char
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Length As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextNeutralwert As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Minimum As Decimal
+            Get
+                Return Me.MinValue
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MinValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ErrorBackColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowNegative As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AbstandHoehe As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AbstandBeschreibung As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueMetrischeMasseinheit As UnitConverterCollection.UnitConverterEnum
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueImperialMasseinheit As UnitConverterCollection.UnitConverterEnum
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property InputBackColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property HighlightOnFocus As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ActivateAutomaticHelp As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitMargin As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ShowUnit As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NumbersOnly As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LocationOffset As System.Drawing.Point
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property IsSearchAutoComplete As Boolean
+
+        ''' <summary>
+        ''' Setzt den Wert des Eingabefelds, wie Value.
+        ''' </summary>
+        Public Sub SetValue(ByVal p_value As String)
+            Me.Value = p_value
+        End Sub
+
     End Class
 
 End Namespace

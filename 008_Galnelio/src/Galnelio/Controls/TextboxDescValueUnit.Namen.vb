@@ -56,6 +56,96 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AdditionalWidth As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueWidth As Integer
+            Get
+                Return Me.WidthValue
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueMinValue As Decimal
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueMaxValue As Decimal
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As String
+            Get
+                Return Me.Text
+            End Get
+            Set(ByVal value As String)
+                Me.Text = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitWidth As Integer
+            Get
+                Return Me.WidthUnit
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitText As String
+            Get
+                Return Me.TextUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextKey As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionWidth As Integer
+            Get
+                Return Me.WidthDescription
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Description As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionVisible As Boolean
+            Get
+                Return Me.labDesc.Visible
+            End Get
+            Set(ByVal value As Boolean)
+                Me.labDesc.Visible = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

@@ -19,6 +19,50 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property fromValue As UnitConverterCollection.UnitConverterEnum
+            Get
+                Return Me.UnitConverter
+            End Get
+            Set(ByVal value As UnitConverterCollection.UnitConverterEnum)
+                Me.UnitConverter = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Toname As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MaximumFrom As Decimal
+            Get
+                Return Me.MaxValueInBaseUnit
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MaxValueInBaseUnit = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MaximumTo As Decimal
+            Get
+                Return Me.MaxValue
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MaxValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NurZahlen As Boolean
+            Get
+                Return Me.NumbersOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.NumbersOnly = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

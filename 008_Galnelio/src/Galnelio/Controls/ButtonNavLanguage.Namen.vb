@@ -1,0 +1,14 @@
+Namespace Galnelio.Controls
+
+    ''' <summary>
+    ''' Die Namen, unter denen die Designer der Masken die Eigenschaften dieses Steuerelements setzen;
+    ''' jeder führt auf die Eigenschaft, die es dafür hat, oder hält den gesetzten Wert.
+    ''' </summary>
+    Partial Class ButtonNavLanguage
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ImageTransparentColor As System.Drawing.Color
+
+    End Class
+
+End Namespace

@@ -1,0 +1,27 @@
+Namespace Galnelio.Controls
+
+    ''' <summary>
+    ''' Die Namen, unter denen die Designer der Masken die Eigenschaften dieses Steuerelements setzen;
+    ''' jeder führt auf die Eigenschaft, die es dafür hat, oder hält den gesetzten Wert.
+    ''' </summary>
+    Partial Class CheckBoxLanguage
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextID As String
+            Get
+                Return Me.TextKey
+            End Get
+            Set(ByVal value As String)
+                Me.TextKey = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextDefault As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Resourcetext As String
+
+    End Class
+
+End Namespace

@@ -1,0 +1,43 @@
+Namespace Galnelio.Controls
+
+    ''' <summary>
+    ''' Die Namen, unter denen die Designer der Masken die Eigenschaften dieses Steuerelements setzen;
+    ''' jeder führt auf die Eigenschaft, die es dafür hat, oder hält den gesetzten Wert.
+    ''' </summary>
+    Partial Class LabelLanguage
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextOriginal As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ForeColorOriginal As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Resourcetext As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextDefault As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextID As String
+            Get
+                Return Me.TextKey
+            End Get
+            Set(ByVal value As String)
+                Me.TextKey = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LanguageKey As String
+            Get
+                Return Me.TextKey
+            End Get
+            Set(ByVal value As String)
+                Me.TextKey = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,89 @@
+Namespace Galnelio.Controls
+
+    ''' <summary>
+    ''' Die Namen, unter denen die Designer der Masken die Eigenschaften dieses Steuerelements setzen;
+    ''' jeder führt auf die Eigenschaft, die es dafür hat, oder hält den gesetzten Wert.
+    ''' </summary>
+    Partial Class ListView
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property RowHeight As Integer
+            Get
+                Return Me.RowHeigth
+            End Get
+            Set(ByVal value As Integer)
+                Me.RowHeigth = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property buttonHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Sortable As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property SortOnColumnClick As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AnzahlEintraege As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolBarPaddings As System.Windows.Forms.Padding
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolBarButtonSpacing As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolBarButtonSize As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolBarBackColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property StripedRows As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ShowToolbar As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ShowCheckboxes As Boolean
+            Get
+                Return Me.CheckBoxes
+            End Get
+            Set(ByVal value As Boolean)
+                Me.CheckBoxes = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MultiLanguageSupportEnabled As Boolean
+
+        ''' <summary>
+        ''' Fügt eine Spalte an, wie addColumn.
+        ''' </summary>
+        Public Function Add(ByVal p_ColumnHeader As ColumnHeader) As ColumnHeader
+            Return Me.addColumn(p_ColumnHeader)
+        End Function
+
+        ''' <summary>
+        ''' Das eingebettete Steuerelement dieses Namens, wie GetEmbeddedControl.
+        ''' </summary>
+        Public Function EmbeddedControlByName(ByVal p_name As String) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_name)
+        End Function
+
+        Public Function GET_WITH_DATA(ByVal p_name As String) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_name)
+        End Function
+
+        ''' <summary>
+        ''' Leert die Liste, wie Clear.
+        ''' </summary>
+        Public Sub clearListView()
+            Me.Clear()
+        End Sub
+
+    End Class
+
+End Namespace

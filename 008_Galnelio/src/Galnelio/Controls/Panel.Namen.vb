@@ -1,0 +1,21 @@
+Namespace Galnelio.Controls
+
+    ''' <summary>
+    ''' Die Namen, unter denen die Designer der Masken die Eigenschaften dieses Steuerelements setzen;
+    ''' jeder führt auf die Eigenschaft, die es dafür hat, oder hält den gesetzten Wert.
+    ''' </summary>
+    Partial Class Panel
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property BackgroundColor As System.Drawing.Color
+            Get
+                Return Me.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.BackColor = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace
