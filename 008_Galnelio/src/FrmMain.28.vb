@@ -40,17 +40,17 @@ Partial Public Class FrmMain
     ''' Detaches the three economics handlers. The method names must match those used when the
     ''' handlers were attached, or the panel keeps calling into this window.
     ''' </summary>
-    Public Sub removeHandlers(ByRef p_receiver As UserWirtschaftlichkeitsFinanzierung)
+    Public Sub removeHandlers(ByRef p_receiver As GUI.Service.UserWirtschaftlichkeitsFinanzierung)
         RemoveHandler p_receiver.wirtschaftlichkeitsDatenSpeichern, AddressOf wirtschaftlichkeitsDatenSpeichern
         RemoveHandler p_receiver.getAnlagengroessenByStueckliste, AddressOf UserPreiskalkulation_getAnlagengroeseByStueckliste
         RemoveHandler p_receiver.wirtschaftlichkeitsDatenholen_EINSTELLUNGEN, AddressOf wirtschaftlichkeitsDatenHolenFuerEinstellung
     End Sub
 
 
-    Public Sub addHandlers(ByRef p_receiver As UserWirtschaftlichkeitsAnalyse)
+    Public Sub addHandlers(ByRef p_receiver As GUI.Service.UserWirtschaftlichkeitsAnalyse)
         AddHandler p_receiver.wirtschaftlichkeitsDatenHolen, AddressOf wirtschaftlichkeitsDatenHolen
     End Sub
-    Public Sub removeHandlers(ByRef p_receiver As UserWirtschaftlichkeitsAnalyse)
+    Public Sub removeHandlers(ByRef p_receiver As GUI.Service.UserWirtschaftlichkeitsAnalyse)
         RemoveHandler p_receiver.wirtschaftlichkeitsDatenHolen, AddressOf wirtschaftlichkeitsDatenHolen
     End Sub
     Public Sub addHandlers(ByRef p_receiver As UserWirtschaftlichkeitAusgabe)
@@ -66,7 +66,7 @@ Partial Public Class FrmMain
     ''' this twice for the same panel attaches each handler twice, so every request would be raised
     ''' twice. Pair each call with exactly one removeHandlers call.
     ''' </summary>
-    Public Sub addHandlers(ByRef p_receiver As UserFilterWechselrichter)
+    Public Sub addHandlers(ByRef p_receiver As GUI.Auslegung.UserFilterWechselrichter)
         AddHandler p_receiver.FilterWechselrichterVorsortieren, AddressOf userFilterWechselrichterAuswerten
 
         AddHandler p_receiver.eventStartBerechnungDerKominationen, AddressOf UserFilterWechselrichter_eventStartBerechnungDerKominationen
@@ -84,7 +84,7 @@ Partial Public Class FrmMain
     ''' stays attached and the panel keeps a reference to this window. The order does not matter.
     ''' Removing a handler that was never attached does nothing.
     ''' </summary>
-    Public Sub removeHandlers(ByRef p_receiver As UserFilterWechselrichter)
+    Public Sub removeHandlers(ByRef p_receiver As GUI.Auslegung.UserFilterWechselrichter)
         RemoveHandler p_receiver.eventWerteLaden, AddressOf UserFilterWechselrichter_eventWerteLaden
         RemoveHandler p_receiver.eventWerteSpeichern, AddressOf UserFilterWechselrichter_eventWerteSpeichern
         RemoveHandler p_receiver.eventTesterAuslegungMoeglich, AddressOf UserFilterWechselrichter_eventTesterAuslegungMoeglich
@@ -146,17 +146,17 @@ Partial Public Class FrmMain
         RaiseEvent eventUserFilterWechselrichterBerechnungDerKominationenBeendet()
     End Sub
 #End Region
-    Public Sub addHandlers(ByRef p_receiver As UserSchnellauslegung)
+    Public Sub addHandlers(ByRef p_receiver As GUI.Report.UserSchnellauslegung)
         AddHandler p_receiver.eventStarteSchnellauslegungAusdruck, AddressOf UserSchnellauslegung_eventStarteSchnellauslegungAusdruck
     End Sub
-    Public Sub removeHandlers(ByRef p_receiver As UserSchnellauslegung)
+    Public Sub removeHandlers(ByRef p_receiver As GUI.Report.UserSchnellauslegung)
         RemoveHandler p_receiver.eventStarteSchnellauslegungAusdruck, AddressOf UserSchnellauslegung_eventStarteSchnellauslegungAusdruck
     End Sub
     ''' <summary>
     ''' The presentation panel's printing and extension requests are handled in this window. As with
     ''' the filter panel, attach only once per panel instance.
     ''' </summary>
-    Public Sub addHandlers(ByRef p_receiver As UserPraesentation)
+    Public Sub addHandlers(ByRef p_receiver As GUI.Report.UserPraesentation)
         AddHandler p_receiver.eventWerteLaden, AddressOf UserPraesentation_eventWerteLaden
         AddHandler p_receiver.eventStarteErweiterung, AddressOf UserPraesentation_eventStarteErweiterung
         AddHandler p_receiver.eventStarteEigeneSeiten, AddressOf UserPraesentation_eventStarteEigeneSeiten
@@ -174,7 +174,7 @@ Partial Public Class FrmMain
     ''' Removes the same eleven handlers that addHandlers attached. Keep both lists in step when
     ''' adding an event.
     ''' </summary>
-    Public Sub removeHandlers(ByRef p_receiver As UserPraesentation)
+    Public Sub removeHandlers(ByRef p_receiver As GUI.Report.UserPraesentation)
         RemoveHandler p_receiver.eventWerteLaden, AddressOf UserPraesentation_eventWerteLaden
         RemoveHandler p_receiver.eventStarteErweiterung, AddressOf UserPraesentation_eventStarteErweiterung
         RemoveHandler p_receiver.eventStarteEigeneSeiten, AddressOf UserPraesentation_eventStarteEigeneSeiten
@@ -195,7 +195,7 @@ Partial Public Class FrmMain
     ''' p_func is passed on unchanged. A subscriber calls it to write the presentation values onto
     ''' the GUI, so nothing is written if nobody subscribes.
     ''' </summary>
-    Private Sub UserPraesentation_eventWerteLaden(p_sender As Object, p_func As UserPraesentation.delegateSchreibeWerte)
+    Private Sub UserPraesentation_eventWerteLaden(p_sender As Object, p_func As GUI.Report.UserPraesentation.delegateSchreibeWerte)
         RaiseEvent eventSchreibeWerteVonPraesentationAufGui(p_sender, p_func)
     End Sub
 #End Region

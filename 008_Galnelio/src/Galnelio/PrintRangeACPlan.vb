@@ -39,7 +39,7 @@ Namespace Galnelio.PVscout
 
             ' Every row uses the height of this one measured string in Arial 10, so all rows are
             ' equally tall whatever their text.
-            newTableRowHeight = Me.MeasureString(My.Resources.PrintRangeACPlan.LängeHauptleistung, m_fontArial10Regular)
+            newTableRowHeight = PrintEngine.MeasureString(My.Resources.PrintRangeACPlan.LängeHauptleistung, m_fontArial10Regular)
             tableRowHeight = newTableRowHeight.Height
 
             '
@@ -63,51 +63,51 @@ Namespace Galnelio.PVscout
                 '
 
                 'Linke Spalte Beschriftung
-                druckeText(My.Resources.ACAnschlussPlan.Länge, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+                Write(My.Resources.ACAnschlussPlan.Länge, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'mittlere Spalte Wert
-                druckeText(m_Projekt.ACAnschlussplan.Hauptleitung.Laenge_m.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Laenge_m.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
                 'rechte Spalte Einheit
-                druckeText(My.Resources.Allgemein.MeterInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+                Write(My.Resources.Allgemein.MeterInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
                 '
                 ' 3. Zeile: Querschnitt
                 '
 
                 'Linke Spalte Beschriftung
-                druckeText(My.Resources.ACAnschlussPlan.Querschnitt, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+                Write(My.Resources.ACAnschlussPlan.Querschnitt, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'mittlere Spalte Wert
-                druckeText(m_Projekt.ACAnschlussplan.Hauptleitung.Querschnitt_mm2.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Querschnitt_mm2.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
                 'rechte Spalte Einheit
-                druckeText(My.Resources.Allgemein.MillimeterQuadraticInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+                Write(My.Resources.Allgemein.MillimeterQuadraticInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
                 '
                 ' 4. Zeile: Kabeltyp
                 '
 
                 'Linke Spalte Beschriftung
-                druckeText(My.Resources.ACAnschlussPlan.Kabeltyp, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+                Write(My.Resources.ACAnschlussPlan.Kabeltyp, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'rechte Spalten Wert
-                druckeText(m_Projekt.ACAnschlussplan.Hauptleitung.Kabeltyp.ToString(), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX + colWidth), tableRowHeight, Alignment.LinksMitte, True)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Kabeltyp.ToString(), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX + colWidth), tableRowHeight, Alignment.LinksMitte, True)
 
                 '
                 ' 5. Zeile: Verlegeart
                 '
 
                 'Linke Spalte Beschriftung
-                druckeText(My.Resources.ACAnschlussPlan.Verlegeart, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+                Write(My.Resources.ACAnschlussPlan.Verlegeart, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'rechte Spalten Wert
-                druckeText(m_Projekt.ACAnschlussplan.Hauptleitung.Verlegeart.ToString(), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX + colWidth), tableRowHeight, Alignment.LinksMitte, True)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Verlegeart.ToString(), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX + colWidth), tableRowHeight, Alignment.LinksMitte, True)
 
                 '
                 ' 6. Zeile: Spannungsfall
                 '
 
                 'Linke Spalte Beschriftung
-                druckeText(My.Resources.ACAnschlussPlan.Spannungsfall, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+                Write(My.Resources.ACAnschlussPlan.Spannungsfall, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'mittlere Spalte Wert
-                druckeText(m_Projekt.ACAnschlussplan.Hauptleitung.Spannungsfall_Prozent.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Spannungsfall_Prozent.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
                 'rechte Spalte Einheit
-                druckeText(My.Resources.Allgemein.ProzentInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+                Write(My.Resources.Allgemein.ProzentInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             End If
 
@@ -136,7 +136,7 @@ Namespace Galnelio.PVscout
 
             ' Uses the same reference string as the main cable table, so rows in both tables have
             ' the same height.
-            newTableRowHeight = Me.MeasureString(My.Resources.PrintRangeACPlan.LängeHauptleistung, m_fontArial10Regular)
+            newTableRowHeight = PrintEngine.MeasureString(My.Resources.PrintRangeACPlan.LängeHauptleistung, m_fontArial10Regular)
             tableRowHeight = newTableRowHeight.Height
 
             '
@@ -154,49 +154,49 @@ Namespace Galnelio.PVscout
             '
             ' Leistung Phase L1
             '
-            druckeText(My.Resources.ACAnschlussPlan.LeistungL1, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write(My.Resources.ACAnschlussPlan.LeistungL1, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
             ' VB "/" yields a fractional result, and the "###,###,##0" format rounds it to whole
             ' kW with the current culture's group separator. For example, 4600 W prints as 5.
-            druckeText((m_Projekt.ACAnschlussplan.LeistungL1_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write((m_Projekt.ACAnschlussplan.LeistungL1_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             '
             ' Leistung Phase L2
             '
-            druckeText(My.Resources.ACAnschlussPlan.LeistungL2, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
-            druckeText((m_Projekt.ACAnschlussplan.LeistungL2_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write(My.Resources.ACAnschlussPlan.LeistungL2, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write((m_Projekt.ACAnschlussplan.LeistungL2_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             '
             ' Leistung Phase L3
             '
-            druckeText(My.Resources.ACAnschlussPlan.LeistungL3, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
-            druckeText((m_Projekt.ACAnschlussplan.LeistungL3_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write(My.Resources.ACAnschlussPlan.LeistungL3, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write((m_Projekt.ACAnschlussplan.LeistungL3_W / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             '
             ' Summe aller Phasen
             '
-            druckeText(My.Resources.ACAnschlussPlan.LeistungGesamt, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write(My.Resources.ACAnschlussPlan.LeistungGesamt, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
             ' The total is summed in watts before dividing and rounding, so it can differ from the
             ' sum of the printed phase values. With 1400 W on each phase, each phase prints 1 but
             ' the total prints 4.
-            druckeText(((m_Projekt.ACAnschlussplan.LeistungL1_W + m_Projekt.ACAnschlussplan.LeistungL2_W + m_Projekt.ACAnschlussplan.LeistungL3_W) / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write(((m_Projekt.ACAnschlussplan.LeistungL1_W + m_Projekt.ACAnschlussplan.LeistungL2_W + m_Projekt.ACAnschlussplan.LeistungL3_W) / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             '
             ' Grenzwert: Maximale Schieflast
             '
-            druckeText(My.Resources.ACAnschlussPlan.Maximaleschieflast, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write(My.Resources.ACAnschlussPlan.Maximaleschieflast, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
             ' This limit is a constant on the ACAnschlussPlan class, so it prints the same for
             ' every project, unlike the project values around it.
-            druckeText((Galnelio.ACAnschlussPlan.ACAnschlussPlan.c_Maximaleschieflast_VA / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write((Galnelio.ACAnschlussPlan.ACAnschlussPlan.c_Maximaleschieflast_VA / 1000).ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
             '
             ' Ermittelte Schieflast
@@ -205,12 +205,12 @@ Namespace Galnelio.PVscout
 
             ' schriftFarbe is used for all three cells of this row, so the row's colour is set in
             ' one place.
-            druckeText(My.Resources.ACAnschlussPlan.Schieflast, m_fontArial10Regular, schriftFarbe, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
+            Write(My.Resources.ACAnschlussPlan.Schieflast, m_fontArial10Regular, schriftFarbe, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
             ' Each row's three calls read the same m_CursorY. Only the unit call passes True as
             ' the last argument, so the row's cells stay on one line.
-            druckeText((m_Projekt.ACAnschlussplan.Schieflast_VA / 1000).ToString("###,###,##0"), m_fontArial10Regular, schriftFarbe, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
+            Write((m_Projekt.ACAnschlussplan.Schieflast_VA / 1000).ToString("###,###,##0"), m_fontArial10Regular, schriftFarbe, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumn), tableRowHeight, Alignment.RechtsMitte, False)
             'einheit
-            druckeText(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, schriftFarbe, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
+            Write(My.Resources.Allgemein.KiloWattInklEinheit, m_fontArial10Regular, schriftFarbe, CSng(ersteSpaltenX + beschriftungsBreite + tableColumn), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 
         End Sub
 

@@ -23,7 +23,7 @@ Namespace GUI.Report
         ''' </summary>
         Private Sub schreibeWerteAufGui(ByVal p_DruckAuswahl As DruckAuswahl, ByVal p_DruckeTypDatumFuerAusdrucke As Galnelio.Typ.ArtenVonDatum)
             If p_DruckeTypDatumFuerAusdrucke IsNot Nothing Then
-                Me.m_cmbDatumFuerAusdrucke.Text = p_DruckeTypDatumFuerAusdrucke.ToString()
+                Me.comboDatum.Text = p_DruckeTypDatumFuerAusdrucke.ToString()
             End If
             ' The date combo is set before this check, so a date type still applies when no
             ' selection is passed.

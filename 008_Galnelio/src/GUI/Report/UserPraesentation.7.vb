@@ -33,7 +33,7 @@ Partial Public Class UserPraesentation
         ' IIf returns Object, so the sign is converted back to Single before it scales the offset.
         sngFaktor = CSng(IIf(bSichtbar, 1, -1))
         'Bezeichnung für Button Ausdrucke aktualisieren bei Klick
-        strText = CStr(IIf(bSichtbar, EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(240534), EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(239160)))
+        strText = CStr(IIf(bSichtbar, r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(240534), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(239160)))
 
         Me.pnlOptionaleAusdrucke.Visible = bSichtbar
         Me.pnlAusdruckeOptional.Visible = bSichtbar

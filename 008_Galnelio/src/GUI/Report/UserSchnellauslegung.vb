@@ -17,7 +17,7 @@ Public Class UserSchnellauslegung
     ''' </summary>
     Public Event eventStarteSchnellauslegungAusdruck(ByVal p_sender As Object, ByVal p_Vorschau As Boolean)
     Private m_loadLV As Boolean
-    Private m_PVModule As List(Of PVModul)
+    Private m_PVModule As List(Of Galnelio.Artikel.PVModul)
     Private m_WR As Wechselrichter
     Private m_ObjectMaxAnzahlPVModule As Galnelio.Controls.StatusMonitor.Objekt
 #End Region
@@ -120,7 +120,7 @@ Public Class UserSchnellauslegung
             'Füllen der Tabelle
             l_An = 1
 
-            For Each l_PVM As PVModul In m_PVModule
+            For Each l_PVM As Galnelio.Artikel.PVModul In m_PVModule
 
                 If l_PVM Is Nothing OrElse l_PVM.ArtikelIstVerfuegbar Then
                     ' The first column is a running number that counts only the modules shown.
@@ -220,7 +220,7 @@ Public Class UserSchnellauslegung
         If ModPVscout.g_projekt.SchnellauslegungPVMArtNr Is Nothing Then Return
 
         For Each item As String In ModPVscout.g_projekt.SchnellauslegungPVMArtNr
-            Dim l_pvm As PVModul = Nothing
+            Dim l_pvm As Galnelio.Artikel.PVModul = Nothing
 
             l_pvm = ModPVscout.getPVModulAusDB(item)
             ' Stored modules that are no longer available are dropped from m_PVModule and stay
@@ -249,10 +249,10 @@ Public Class UserSchnellauslegung
         Next
     End Sub
 
-    Private Function getCheckedPVModule() As List(Of PVModul)
-        Dim l_pvm As New List(Of PVModul)
+    Private Function getCheckedPVModule() As List(Of Galnelio.Artikel.PVModul)
+        Dim l_pvm As New List(Of Galnelio.Artikel.PVModul)
         For Each l_lvl As System.Windows.Forms.ListViewItem In Me.lvPVModule.Items
-            If l_lvl.Checked Then l_pvm.Add(DirectCast(l_lvl.Tag, PVModul))
+            If l_lvl.Checked Then l_pvm.Add(DirectCast(l_lvl.Tag, Galnelio.Artikel.PVModul))
             ' The loop stops once a sixth checked module is found, so the list never holds more
             ' than six. The ItemChecked handler relies on seeing that sixth entry to reject the
             ' latest check.
@@ -265,10 +265,10 @@ Public Class UserSchnellauslegung
     ''' Article numbers of the checked modules, in list order.
     ''' </summary>
     Private Function getCheckedPVModuleArtikelnummern() As List(Of String)
-        Dim listePVM As List(Of PVModul)
+        Dim listePVM As List(Of Galnelio.Artikel.PVModul)
         listePVM = Me.getCheckedPVModule()
         Dim l_listArtikelnummern As New List(Of String)
-        For Each item As PVModul In listePVM
+        For Each item As Galnelio.Artikel.PVModul In listePVM
             l_listArtikelnummern.Add(CType(item, Artikel).Artikelnummer)
         Next
 
@@ -387,7 +387,7 @@ Public Class UserSchnellauslegung
 
         listeAuslegung = New Dictionary(Of String, Dictionary(Of Integer, Dictionary(Of String, Dictionary(Of Integer, Dictionary(Of String, List(Of Verschaltung))))))
 
-        For Each l_pvModul As PVModul In Me.getCheckedPVModule()
+        For Each l_pvModul As Galnelio.Artikel.PVModul In Me.getCheckedPVModule()
 
             With l_uebergabeParameterVarianz
                 ' This changes the project's own roofs. After the run every roof carries the last
@@ -683,7 +683,7 @@ Public Class UserSchnellauslegung
     Private Sub lvPVModule_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lvPVModule.ItemChecked
         ' Check changes made while the list is loading are ignored.
         If m_loadLV = False Then Exit Sub
-        Dim listPVM As List(Of PVModul)
+        Dim listPVM As List(Of Galnelio.Artikel.PVModul)
         ' The limit message is cleared on every change and set again only when the limit is
         ' exceeded.
         EventHandling.resetStatusMonitorSub(Me, m_ObjectMaxAnzahlPVModule)

@@ -1,0 +1,32 @@
+Imports Galnelio.Controls
+
+Namespace GUI.Report
+    ''' <summary>
+    ''' Die Namen, unter denen die Teile der Seite Präsentation ihre Hilfsroutinen rufen; jeder führt auf
+    ''' die Routine, die es dafür gibt.
+    ''' </summary>
+    Partial Class UserPraesentation
+        Inherits Galnelio.UserControl
+
+        ''' <summary>Setzt das Auswahlkästchen einer Ausdruckseite, wie checkCheckBoxIfEnabled.</summary>
+        Private Sub setzeAuswahl(ByVal p_cb As CheckBoxLanguage, ByVal p_check As Boolean, ByVal p_was As DruckAuswahl.enumWasIstZuDrucken)
+            Me.checkCheckBoxIfEnabled(p_cb, p_check, p_was)
+        End Sub
+
+        ''' <summary>Meldet die geänderte Auswahl einer Ausdruckseite, wie doEventDruckAuswahlChanged.</summary>
+        Private Sub setIsDruckAuswahlChange(ByVal p_seite As UserPraesentation, ByVal p_cb As CheckBoxLanguage, ByVal p_was As DruckAuswahl.enumWasIstZuDrucken)
+            p_seite.doEventDruckAuswahlChanged(p_cb, p_was)
+        End Sub
+
+        ''' <summary>Gibt die Anzahl einer Ausdruckseite frei oder sperrt sie, wie doEventDruckAuswahlChangedSetNumeric.</summary>
+        Private Sub setAnzahlEnabled(ByVal p_numeric As Galnelio.Controls.NumericUpDown, ByVal p_Enable As Boolean)
+            Me.doEventDruckAuswahlChangedSetNumeric(p_numeric, p_Enable)
+        End Sub
+
+        ''' <summary>Die Beschriftung einer Ausdruckseite übernimmt den Text ihres Auswahlkästchens.</summary>
+        Private Sub uebernehmeText(ByVal p_label As LabelLanguage, ByVal p_text As String)
+            p_label.Text = p_text
+        End Sub
+
+    End Class
+End Namespace
