@@ -16,7 +16,7 @@ Partial Public Class UserACAnschlussplan
         RaiseEvent KabelmaterialHV_Changed(sender, DirectCast(comboKabelmaterialAbHV.SelectedEnumValue, Kabelmaterial))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
         RaiseEvent GetAnschlussPlan(sender, anschlussplan, Nothing)
-        SchreibeWerte(anschlussplan)
+        schreibeWerteAufGui(anschlussplan)
     End Sub
 
     ''' <summary>
@@ -33,7 +33,7 @@ Partial Public Class UserACAnschlussplan
         RaiseEvent Kabelquerschnitt_AbHV_Changed(sender, CType(comboKabelQuerschnittAbHV.SelectedEnumValue, KabelQuerschnitt))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
         RaiseEvent GetAnschlussPlan(sender, anschlussplan, Nothing)
-        SchreibeWerte(anschlussplan)
+        schreibeWerteAufGui(anschlussplan)
     End Sub
 
     ''' <summary>
@@ -45,7 +45,7 @@ Partial Public Class UserACAnschlussplan
         RaiseEvent Kabellaenge_AbHV_Changed(sender, Double.Parse(tbKabellaengeAbHV.Text))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
         RaiseEvent GetAnschlussPlan(sender, anschlussplan, Nothing)
-        SchreibeWerte(anschlussplan)
+        schreibeWerteAufGui(anschlussplan)
     End Sub
 
     Private Sub comboKabelmaterialAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs)

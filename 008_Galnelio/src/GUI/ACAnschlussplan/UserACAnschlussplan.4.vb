@@ -60,11 +60,11 @@ Namespace GUI.ACAnschlussplan
                 ' The limit is the larger of 5 and the inverter count. With 3 inverters it is 5,
                 ' with 12 it is 12. It is set before the count is written, so a count up to the
                 ' number of inverters fits.
-                nudAnzahlUnterverteilungen.Maximum = New Decimal(Math.Max(5, p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Length))
+                nudAnzahlUnterverteilungen.Maximum = New Decimal(Math.Max(5, p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Count))
                 nudAnzahlUnterverteilungen.Text = CStr(p_Anschlussplan.AnzahlUnterverteilungen)
 
                 ' Vorgaben für alle Wechselrichter vom ersten Wechselrichter übernehmen
-                If p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Length > 0 Then
+                If p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Count > 0 Then
                     ersterWR = p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem(0)
 
                     idxAlle = -1
@@ -91,7 +91,7 @@ Namespace GUI.ACAnschlussplan
                 loescheListView()
 
                 ' Eine Zeile je Wechselrichter
-                For i As Integer = 0 To p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Length - 1
+                For i As Integer = 0 To p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                     wrItem = p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem(i)
 
                     'Item Anlegen

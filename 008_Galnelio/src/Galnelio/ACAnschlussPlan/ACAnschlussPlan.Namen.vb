@@ -1,0 +1,86 @@
+Namespace Galnelio.ACAnschlussPlan
+
+' Die Namen, unter denen die Seite des AC-Anschlussplans den Plan liest.
+Partial Public Class ACAnschlussPlan
+
+    ''' <summary>Die Hauptverteilung der Seite ist die Hauptleitung des Plans.</summary>
+    Public Property Hauptverteilung As ItemHauptleitung
+        Get
+            Return Hauptleitung
+        End Get
+        Set(value As ItemHauptleitung)
+            Hauptleitung = value
+        End Set
+    End Property
+
+    ''' <summary>Die Zahl der angelegten Unterverteilungen.</summary>
+    Public ReadOnly Property AnzahlUnterverteilungen As Integer
+        Get
+            If m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return 0
+            Return m_arrACAnschlussplanUnterverteilungItem.Count
+        End Get
+    End Property
+
+    Public Function GetUnterverteilungItem(ByVal p_ID As Integer) As ItemUnterverteilung
+        Return getACAnschlussPlanItemUnterverteilungByID(p_ID)
+    End Function
+
+    ''' <summary>Die Hauptsicherung vor dem Zähler, wie der Plan sie berechnet.</summary>
+    Public ReadOnly Property StandardUeberstromschutzNennstrom As Decimal
+        Get
+            Return getHauptACSicherungVorZaeler()
+        End Get
+    End Property
+
+    ' Die Namen, unter denen die Berechnungen in ModPVscout den Plan lesen und setzen.
+    Public Function GetWechselrichterItem(ByVal p_ID As Integer) As ItemWechselrichter
+        Return getACAnschlussPlanItemWechselrichterByID(p_ID)
+    End Function
+
+    Public Function getWechselrichterVonID(ByVal p_ID As Integer) As ItemWechselrichter
+        Return getACAnschlussPlanItemWechselrichterByID(p_ID)
+    End Function
+
+    Public Sub addWechselrichter(ByVal p_Item As ItemWechselrichter)
+        addACAnschlussPlanWechselrichterItem(p_Item)
+    End Sub
+
+    ''' <summary>Die Leitung ab der Hauptverteilung (zum Zähler).</summary>
+    Public Property HauptleitungAbHV As ItemHauptleitung
+        Get
+            Return Hauptleitung
+        End Get
+        Set(value As ItemHauptleitung)
+            Hauptleitung = value
+        End Set
+    End Property
+
+    ''' <summary>Die Leitung ab dem Zähler.</summary>
+    Public Property HauptleitungAbZaehler As ItemZaehlerleitung
+        Get
+            Return Zaehlerleitung
+        End Get
+        Set(value As ItemZaehlerleitung)
+            Zaehlerleitung = value
+        End Set
+    End Property
+
+    ''' <summary>Summe der AC-Nennleistungen (VA) aller Wechselrichter des Plans.</summary>
+    Public ReadOnly Property WechselrichterNennleistung_Summe_Watt As Decimal
+        Get
+            Dim summe As Decimal = 0D
+            If m_arrACAnschlussplanWechselrichterItem Is Nothing Then Return summe
+            For Each item As ItemWechselrichter In m_arrACAnschlussplanWechselrichterItem
+                If item IsNot Nothing AndAlso item.Wechselrichter IsNot Nothing Then summe += item.Wechselrichter.PacNenn_VA
+            Next
+            Return summe
+        End Get
+    End Property
+
+    Public Function Clone() As ACAnschlussPlan
+        Return Copy()
+    End Function
+
+End Class
+
+End Namespace

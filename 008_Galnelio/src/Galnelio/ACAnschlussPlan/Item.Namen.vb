@@ -1,0 +1,35 @@
+Namespace Galnelio.ACAnschlussPlan
+
+' Die Namen, unter denen die Seite des AC-Anschlussplans die Leitung eines Eintrags liest und setzt.
+Partial Public Class Item
+
+    Public Property Kabellaenge As Decimal
+        Get
+            Return KabelLaenge_m
+        End Get
+        Set(value As Decimal)
+            KabelLaenge_m = value
+        End Set
+    End Property
+
+    Public Property Kabelquerschnitt As Decimal
+        Get
+            Return KabelQuerschnitt_qmm
+        End Get
+        Set(value As Decimal)
+            KabelQuerschnitt_qmm = value
+        End Set
+    End Property
+
+    Public Property Spannungsabfall As Decimal
+        Get
+            Return Spannungsabfall_prozent
+        End Get
+        Set(value As Decimal)
+            Spannungsabfall_prozent = value
+        End Set
+    End Property
+
+End Class
+
+End Namespace
