@@ -3,7 +3,8 @@ Partial Public Class FrmAuslegung
   ''' Values are read once, after InitializeComponent creates the labels; later project changes
   ''' won't refresh this dialog.
   ''' </summary>
-  Public Sub New()
+  Public Sub New(ByVal p_Parent As System.Windows.Forms.Form, ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_KombinationNummer As Integer)
+    kombination = p_Kombination
 
     ' Dieser Aufruf ist für den Designer erforderlich.
     InitializeComponent()

@@ -6,7 +6,7 @@ Namespace Galnelio.Auslegung
     ''' Galnelio.Verschaltung.KonvertToVerschaltung baut ihn aus einer berechneten Verschaltung;
     ''' Kombination.Data, die Ertragsberechnung und die Nachverschaltung lesen ihn.
     ''' </summary>
-    Public Class Verschaltung
+    Partial Public Class Verschaltung
         Private m_Name As String = String.Empty
         Private m_Id As String = String.Empty
 

@@ -6,6 +6,13 @@ Namespace Galnelio.Auslegung.Stufe
     Public Class Modulverteiler
         Inherits Base
         Public Property Modulverteiler As Galnelio.Artikel.Modulverteiler
+
+        ''' <summary>Der Artikel der Stufe.</summary>
+        Public ReadOnly Property Artikel As Galnelio.Artikel.Modulverteiler
+            Get
+                Return Modulverteiler
+            End Get
+        End Property
     End Class
 
 End Namespace

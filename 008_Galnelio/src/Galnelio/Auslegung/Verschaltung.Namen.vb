@@ -1,0 +1,98 @@
+Namespace Galnelio.Auslegung
+
+    ' Die Namen, unter denen Projekt, Ausdruck, ModPVscout und die Auslegungsseiten die Stufen und
+    ' Summen des Datensatzes lesen. Die Stufen setzt Galnelio.Verschaltung.KonvertToVerschaltung aus
+    ' der berechneten Verschaltung; hier werden sie nur unter diesen Namen gereicht.
+    Partial Public Class Verschaltung
+
+        ''' <summary>Der erste Modulverteiler (Stufe 1).</summary>
+        Public Property Modulverbinder1 As Galnelio.Auslegung.Stufe.Modulverteiler
+            Get
+                Return ModulverteilerStufe1
+            End Get
+            Set(value As Galnelio.Auslegung.Stufe.Modulverteiler)
+                ModulverteilerStufe1 = value
+            End Set
+        End Property
+
+        ''' <summary>Der zweite Modulverteiler (Stufe 2).</summary>
+        Public Property Modulverbinder2 As Galnelio.Auslegung.Stufe.Modulverteiler
+            Get
+                Return ModulverteilerStufe2
+            End Get
+            Set(value As Galnelio.Auslegung.Stufe.Modulverteiler)
+                ModulverteilerStufe2 = value
+            End Set
+        End Property
+
+        Public ReadOnly Property MV1 As Galnelio.Auslegung.Stufe.Modulverteiler
+            Get
+                Return ModulverteilerStufe1
+            End Get
+        End Property
+
+        Public ReadOnly Property MV2 As Galnelio.Auslegung.Stufe.Modulverteiler
+            Get
+                Return ModulverteilerStufe2
+            End Get
+        End Property
+
+        ''' <summary>Der DC-Freischalter vor dem Wechselrichter.</summary>
+        Public Property DCFreischalter As Galnelio.Auslegung.Stufe.Freischalter
+            Get
+                Return DCFreischalterStufe
+            End Get
+            Set(value As Galnelio.Auslegung.Stufe.Freischalter)
+                DCFreischalterStufe = value
+            End Set
+        End Property
+
+        Public ReadOnly Property Freischalter As Galnelio.Auslegung.Stufe.Freischalter
+            Get
+                Return DCFreischalterStufe
+            End Get
+        End Property
+
+        ''' <summary>Der Y-Stecker (die einzige Y-Stecker-Stufe des Datensatzes).</summary>
+        Public Property StufeYStecker1 As Galnelio.Auslegung.Stufe.YStecker
+            Get
+                Return YStecker
+            End Get
+            Set(value As Galnelio.Auslegung.Stufe.YStecker)
+                YStecker = value
+            End Set
+        End Property
+
+        ''' <summary>Der eingestellte Leistungsfaktor cos phi der Verschaltung.</summary>
+        Public Property CosPhi_Eingestellt As Decimal
+            Get
+                Return VerschaltungsLeistungsfaktor_cosPhi
+            End Get
+            Set(value As Decimal)
+                VerschaltungsLeistungsfaktor_cosPhi = value
+            End Set
+        End Property
+
+        ''' <summary>Summe der Stränge aller Anschlussklemmen.</summary>
+        Public Function getAnzahlStraengeGesamt() As Integer
+            Dim summe As Integer = 0
+            If ArrAnschlussklemmen Is Nothing OrElse ArrAnschlussklemmen.ArrAnschlussklemmen Is Nothing Then Return summe
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In ArrAnschlussklemmen.ArrAnschlussklemmen
+                If klemme IsNot Nothing Then summe += klemme.AnzStrings
+            Next
+            Return summe
+        End Function
+
+        ''' <summary>Summe der Module aller Anschlussklemmen (Stränge mal Module je Strang).</summary>
+        Public Function getModuleAnzahl() As Integer
+            Dim summe As Integer = 0
+            If ArrAnschlussklemmen Is Nothing OrElse ArrAnschlussklemmen.ArrAnschlussklemmen Is Nothing Then Return summe
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In ArrAnschlussklemmen.ArrAnschlussklemmen
+                If klemme IsNot Nothing Then summe += klemme.AnzStrings * klemme.AnzModuleProString
+            Next
+            Return summe
+        End Function
+
+    End Class
+
+End Namespace
