@@ -44,6 +44,7 @@ Partial Public Class UserAuslegungItem
         MyBase.New()
 
         Me.InitializeComponent()
+        Me.verbindeStufenbilder()
 
         ' UserPaint with AllPaintingInWmPaint and DoubleBuffer makes the control draw itself in
         ' one buffered pass, so redraws do not flicker.
