@@ -81,6 +81,32 @@ Partial Public Class ACAnschlussPlan
         Return Copy()
     End Function
 
+    ' Die Namen, unter denen der Ausdruck des AC-Plans die Leistungen je Phase liest.
+    Public ReadOnly Property LeistungL1_W As Decimal
+        Get
+            Return getLeistungVonPhaseEins_W()
+        End Get
+    End Property
+
+    Public ReadOnly Property LeistungL2_W As Decimal
+        Get
+            Return getLeistungVonPhaseZwei_W()
+        End Get
+    End Property
+
+    Public ReadOnly Property LeistungL3_W As Decimal
+        Get
+            Return getLeistungVonPhaseDrei_W()
+        End Get
+    End Property
+
+    ''' <summary>Die Schieflast zwischen den Phasen (VA).</summary>
+    Public ReadOnly Property Schieflast_VA As Decimal
+        Get
+            Return getSchieflastVonAllenPhasen_W()
+        End Get
+    End Property
+
 End Class
 
 End Namespace

@@ -30,6 +30,37 @@ Partial Public Class Item
         End Set
     End Property
 
+    ' Die Namen, unter denen der Ausdruck des AC-Plans (PrintRangeACPlan) die Leitung liest.
+    Public ReadOnly Property Laenge_m As Decimal
+        Get
+            Return KabelLaenge_m
+        End Get
+    End Property
+
+    Public ReadOnly Property Querschnitt_mm2 As Decimal
+        Get
+            Return KabelQuerschnitt_qmm
+        End Get
+    End Property
+
+    Public ReadOnly Property Kabeltyp As Galnelio.Typ.Kabelmaterial
+        Get
+            Return KabelMaterial
+        End Get
+    End Property
+
+    Public ReadOnly Property Verlegeart As Galnelio.Typ.KabelVerlegeart
+        Get
+            Return KabelVerlegeart
+        End Get
+    End Property
+
+    Public ReadOnly Property Spannungsfall_Prozent As Decimal
+        Get
+            Return Spannungsabfall_prozent
+        End Get
+    End Property
+
 End Class
 
 End Namespace

@@ -1,0 +1,41 @@
+Namespace Galnelio
+
+' Die Namen, unter denen die Ertragsrechnung der Verschaltung (Verschaltung.10) die Abriegelung,
+' den Leistungsfaktor und die Leistung des Generators liest.
+Partial Public Class Verschaltung
+
+    ''' <summary>Die Abriegelung des Wechselrichters in Prozent (100 = keine).</summary>
+    Public Property AbriegelungProzent As Double
+        Get
+            Return Abriegelung_Wechselrichter_Prozent
+        End Get
+        Set(value As Double)
+            Abriegelung_Wechselrichter_Prozent = value
+        End Set
+    End Property
+
+    ''' <summary>Die Abriegelung als Faktor: 70 % geben 0,7; 1 heißt keine Abriegelung.</summary>
+    Public Function getAbriegelungFaktor() As Double
+        Return Abriegelung_Wechselrichter_Prozent / 100.0
+    End Function
+
+    ''' <summary>Der Faktor, mit dem der Wechselrichter seine Leistung stellt: der eingestellte cos phi.</summary>
+    Public ReadOnly Property WechselrichterFaktor As Decimal
+        Get
+            Return LeistungsfaktorCosPhi_absolut
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die MPP-Leistung aller Module der Verschaltung bei der Einstrahlung p_EinstrahlungsKlasse
+    ''' (W/m²) und der Temperatur p_Temperatur_grad, wie calcEnergieAngebot_W sie rechnet:
+    ''' Modulanzahl mal Impp mal Vmpp.
+    ''' </summary>
+    Public Function PmppString(ByVal p_EinstrahlungsKlasse As Integer, ByVal p_Temperatur_grad As Decimal) As Decimal
+        If Me.PVModul Is Nothing Then Return Decimal.Zero
+        Return berechneAnzahlPVModule() * Me.PVModul.calcImpp(p_Temperatur_grad, p_EinstrahlungsKlasse, False) * Me.PVModul.calcVmpp(p_Temperatur_grad, p_EinstrahlungsKlasse, False)
+    End Function
+
+End Class
+
+End Namespace
