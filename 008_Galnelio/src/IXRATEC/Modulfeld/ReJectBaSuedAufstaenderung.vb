@@ -138,7 +138,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
                                   skalierungsFaktor As Single)
 
 
-        Dim _tmp As New SortedDictionary(Of Double, List(Of Strecke))
+        Dim _tmp As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
         ' Half of rail width plus gap, converted from metres to millimetres (x1000/2); e.g. 0.04 m
         ' + 0.02 m gives 30 mm, the offset of a ground rail left of each column edge.
         Dim SpBreite_mm As Single = (SchienenbreiteEindimensional_m + HorizontalAbstand_m) * 500
@@ -153,13 +153,13 @@ Partial Public Class ReJectBaSuedAufstaenderung
                 key2 = modulSpalte.X_Rechts_mm - SpBreite_mm
 
                 If Not _tmp.ContainsKey(key) Then
-                    _tmp.Add(key, New List(Of Strecke))
+                    _tmp.Add(key, New List(Of Galnelio.Dachzeichnung.Strecke))
                 End If
                 If Not _tmp.ContainsKey(key2) Then
-                    _tmp.Add(key2, New List(Of Strecke))
+                    _tmp.Add(key2, New List(Of Galnelio.Dachzeichnung.Strecke))
                 End If
-                _tmp(key).Add(New Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
-                _tmp(key2).Add(New Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
+                _tmp(key).Add(New Galnelio.Dachzeichnung.Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
+                _tmp(key2).Add(New Galnelio.Dachzeichnung.Strecke(modulSpalte.Y_Oben_mm, modulSpalte.Y_Unten_mm))
 
             Next
         Next
@@ -168,7 +168,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
         For Each de In _tmp
             ' The spans collected at each x-position are turned into rails, and every created rail
             ' starts out selected.
-            Dim strecken As List(Of Strecke) = Strecke.bildeStrecken(de.Value)
+            Dim strecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(de.Value)
             For Each str In strecken
                 ' Millimetres are divided by 10 and metres multiplied by 100, so position and size
                 ' reach the rail in the same unit.
@@ -210,7 +210,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
                                     RoofElemente As RoofElemente, _
                                     skalierungsFaktor As Single)
 
-        Dim _tmp As New SortedDictionary(Of Double, List(Of Strecke))
+        Dim _tmp As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
         Dim SpBreite_mm As Single = (SchienenbreiteEindimensional_m + HorizontalAbstand_m) * 500
         For Each ModulReihen In ModulReihenVonOben.Values
             ' Every row of one group is keyed by the bottom edge of its first row, so all of the
@@ -218,17 +218,17 @@ Partial Public Class ReJectBaSuedAufstaenderung
             Dim key As Double = ModulReihen(0).Y_Unten_mm
             For Each modulReihe In ModulReihen
                 If Not _tmp.ContainsKey(key) Then
-                    _tmp.Add(key, New List(Of Strecke))
+                    _tmp.Add(key, New List(Of Galnelio.Dachzeichnung.Strecke))
 
                 End If
                 ' Each row's span is extended by 35 mm on both sides before rails are formed.
-                _tmp(key).Add(New Strecke(modulReihe.X_Links_mm - 35, modulReihe.X_Rechts_mm + 35))
+                _tmp(key).Add(New Galnelio.Dachzeichnung.Strecke(modulReihe.X_Links_mm - 35, modulReihe.X_Rechts_mm + 35))
             Next
         Next
 
 
         For Each de In _tmp
-            Dim strecken As List(Of Strecke) = Strecke.bildeStrecken(de.Value)
+            Dim strecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(de.Value)
             For Each str In strecken
                 Dim loc As New PointF(str.Start / 10, de.Key / 10)
                 Dim size As New SizeF(str.Laenge / 10, SchienenbreiteEindimensional_m * 100)
@@ -273,7 +273,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
     ''' <summary>
     ''' Extending rails is not available here; any call throws.
     ''' </summary>
-    Public Overrides Sub schienenVerlaengern(p_Modul As PVModul, p_Richtung As Richtung)
+    Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Richtung)
         Throw New NotSupportedException
     End Sub
 
@@ -297,7 +297,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
     End Sub
 #End Region
 
-    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), _
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                                                                         p_AbstandHorizontal_mm As Double, _
                                                                         p_AbstandVertikal_mm As Double, _
                                                                         ByRef r_dach As Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
@@ -309,23 +309,23 @@ Partial Public Class ReJectBaSuedAufstaenderung
         p_AbstandVertikal_mm *= (1 + dreiProzent)
 
         ' initiales befüllen der Nachbern. 
-        For Each m As PVModul In p_ListeModule
+        For Each m As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             ' Neighbour lists are rebuilt from scratch so that links from an earlier grouping do
             ' not survive.
-            m.LinkeNachbarn = New List(Of PVModul)
-            m.RechteNachbarn = New List(Of PVModul)
-            m.ObereNachbarn = New List(Of PVModul)
-            m.UntereNachbarn = New List(Of PVModul)
+            m.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            m.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            m.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            m.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Next
 
         ' nun die wirklichen Nachbarn ermitteln
-        For Each m1 As PVModul In p_ListeModule
+        For Each m1 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             Dim m1Left As Double = m1.PositionInMM.X
             Dim m1right As Double = m1.PositionInMM.X + m1.sizeInMM.Width
             Dim m1Top As Double = m1.PositionInMM.Y
             Dim m1Bottom As Double = m1.PositionInMM.Y + m1.sizeInMM.Height
 
-            For Each m2 As PVModul In p_ListeModule
+            For Each m2 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If m1 Is m2 Then
                     Continue For
                 End If
@@ -392,7 +392,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
 
 
         ' nun die eigentließen Modulfelder ermitteln.
-        Dim modules As New List(Of PVModul)
+        Dim modules As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         modules.AddRange(p_ListeModule)
         Dim ergListe As List(Of IModulFeld) = Nothing
 
@@ -400,7 +400,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
         ' contains modules(0).
         While modules.Count > 0
 
-            Dim tListe As New List(Of PVModul)
+            Dim tListe As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             tListe = erzeugeZusammenhaengendesFeld(modules(0), tListe)
             If ergListe Is Nothing Then
                 ergListe = New List(Of IModulFeld)
@@ -422,12 +422,12 @@ Partial Public Class ReJectBaSuedAufstaenderung
     ''' Portrait and landscape modules are grouped separately with their own gaps, so they never end
     ''' up in the same field.
     ''' </summary>
-    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
         ' hier machen wir nix Besonderes, ausser dass wir ModulFelder für Quer und Hochkant ermitteln.
-        Dim listeQuer As New List(Of PVModul)
-        Dim listeHochkant As New List(Of PVModul)
+        Dim listeQuer As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listeHochkant As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
-        For Each mod1 As PVModul In p_ListeModule
+        For Each mod1 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             If mod1.Hochkant Then
                 listeHochkant.Add(mod1)
             Else

@@ -251,7 +251,7 @@ Namespace LANDANEX.Modulfeld
         Private Sub setzeBodenschienen(ByVal SchienenbreiteEindimensional_m As Single, ByVal VertikalAbstand_m As Single, ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single, ByVal p_Spannweite_m As Double, ByVal p_YPosModulfeldOben_m As Double, ByVal p_YPosModulfeldUnten_m As Double,
                                       ByVal p_ModulfeldHoehe As Double)
 
-            Dim ModulStrecken As New SortedDictionary(Of String, List(Of Strecke))
+            Dim ModulStrecken As New SortedDictionary(Of String, List(Of Galnelio.Dachzeichnung.Strecke))
             For Each lstLinksSpalte As List(Of ModulReihe) In Me.ModulReihenVonOben.Values
                 For Each lstModReihe As ModulReihe In lstLinksSpalte
                     For Each m As PVModul In lstModReihe.ModuleDerReihe
@@ -259,18 +259,18 @@ Namespace LANDANEX.Modulfeld
                         ' generator unit. Each group becomes its own run of ground rails. The keys
                         ' are strings, so the SortedDictionary orders them by text, not by number.
                         Dim key2 As String = CType(m.Y_Unten_mm * 10, String) & Galnelio.Helper.Schluesseldelimiter & Galnelio_Forms.GOK & CType(getGeneratorEinheit(lstModReihe).X_Links_mm, String)
-                        If Not ModulStrecken.ContainsKey(key2) Then ModulStrecken.Add(key2, New List(Of Strecke))
-                        ModulStrecken(key2).Add(New Strecke(m.Y_Unten_mm * 10, m.Y_Unten_mm * 10 + m.Y_Hoehe_mm))
+                        If Not ModulStrecken.ContainsKey(key2) Then ModulStrecken.Add(key2, New List(Of Galnelio.Dachzeichnung.Strecke))
+                        ModulStrecken(key2).Add(New Galnelio.Dachzeichnung.Strecke(m.Y_Unten_mm * 10, m.Y_Unten_mm * 10 + m.Y_Hoehe_mm))
                     Next
                 Next
             Next
 
-            For Each zeileSpalteStrecken As KeyValuePair(Of String, List(Of Strecke)) In ModulStrecken
+            For Each zeileSpalteStrecken As KeyValuePair(Of String, List(Of Galnelio.Dachzeichnung.Strecke)) In ModulStrecken
                 ' Neighbouring module sections in a group are merged into longer strips, one
                 ' ground rail per strip.
-                Dim bodenSchienenStrecken As List(Of Strecke) = Strecke.bildeStrecken(zeileSpalteStrecken.Value)
+                Dim bodenSchienenStrecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(zeileSpalteStrecken.Value)
 
-                For Each sTr As Strecke In bodenSchienenStrecken
+                For Each sTr As Galnelio.Dachzeichnung.Strecke In bodenSchienenStrecken
                     Dim stirnseite As String = CType(Galnelio.Helper.mySplitString(zeileSpalteStrecken.Key, Galnelio.Helper.Schluesseldelimiter)(1), String)
                     Dim silbenZeileSpalte As String() = Galnelio.Helper.mySplitString(zeileSpalteStrecken.Key, Galnelio.Helper.Schluesseldelimiter)
                     ' Undoes the factor ten from the key to get back the Y position.

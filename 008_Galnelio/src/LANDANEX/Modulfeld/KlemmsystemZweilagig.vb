@@ -16,14 +16,14 @@ Namespace LANDANEX.Modulfeld
     Public Class KlemmsystemZweilagig
         Inherits PVscout.Gestellsystem.StatischesModulfeld
 
-        Private m_GrundSchienen As List(Of Rail)
-        Private m_ModultraegerSchienen As List(Of Rail)
-        Private m_BefestigungsPunkte As List(Of RafterPoint)
+        Private m_GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Private m_ModultraegerSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
         ''' <summary>
         ''' Instances are created only by the field grouping in erzeugeZusammenGefassteModulFelder.
         ''' </summary>
-        Private Sub New(p_Module As List(Of PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Private Sub New(p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
 
@@ -31,38 +31,38 @@ Namespace LANDANEX.Modulfeld
         ''' The getter creates an empty list on demand, so reading this property never yields
         ''' Nothing, even after Nothing was assigned.
         ''' </summary>
-        Public Property GrundSchienen As List(Of Rail)
+        Public Property GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
                 If m_GrundSchienen Is Nothing Then
-                    m_GrundSchienen = New List(Of Rail)
+                    m_GrundSchienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                 End If
                 Return m_GrundSchienen
             End Get
-            Set(value As List(Of Rail))
+            Set(value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_GrundSchienen = value
             End Set
         End Property
 
-        Public Property ModultraegerSchienen As List(Of Rail)
+        Public Property ModultraegerSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
                 If m_ModultraegerSchienen Is Nothing Then
-                    m_ModultraegerSchienen = New List(Of Rail)
+                    m_ModultraegerSchienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                 End If
                 Return m_ModultraegerSchienen
             End Get
-            Set(value As List(Of Rail))
+            Set(value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_ModultraegerSchienen = value
             End Set
         End Property
 
-        Public Property BefestigungsPunkte As List(Of RafterPoint)
+        Public Property BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Get
                 If m_BefestigungsPunkte Is Nothing Then
-                    m_BefestigungsPunkte = New List(Of RafterPoint)
+                    m_BefestigungsPunkte = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
                 End If
                 Return m_BefestigungsPunkte
             End Get
-            Set(value As List(Of RafterPoint))
+            Set(value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
                 m_BefestigungsPunkte = value
             End Set
         End Property
@@ -89,7 +89,7 @@ Namespace LANDANEX.Modulfeld
         ''' covering, or the rafters of a rafter roof. Every other case uses horizontal
         ''' constructions.
         ''' </summary>
-        Public ReadOnly Property DachKonstruktionen As List(Of Dachkonstruktion)
+        Public ReadOnly Property DachKonstruktionen As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
             Get
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return Me.getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
@@ -171,9 +171,9 @@ Namespace LANDANEX.Modulfeld
             Get
                 Dim anzahl As Integer = 0
 
-                For Each Reihe As Rail In ModultraegerSchienen
-                    Dim Schnittpunkte As New List(Of Rail)
-                    Schnittpunkte = GrundSchienen.FindAll(Function(Grund As Rail)
+                For Each Reihe As Galnelio.Dachzeichnung.Controls.Rail In ModultraegerSchienen
+                    Dim Schnittpunkte As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
+                    Schnittpunkte = GrundSchienen.FindAll(Function(Grund As Galnelio.Dachzeichnung.Controls.Rail)
                                                               Return (Grund.Right_cm > Reihe.Left_cm) AndAlso (Grund.Left_cm < Reihe.Right_cm) _
                                                                   AndAlso (Reihe.Bottom_cm > Grund.Top_cm) AndAlso (Reihe.Top_cm < Grund.Bottom_cm)
                                                           End Function)
@@ -206,7 +206,7 @@ Namespace LANDANEX.Modulfeld
                 If Not (ModulausrichtungHochkant AndAlso belegteMontageschiene) Then
                     If Not ModulausrichtungHochkant Then
                         If Not belegteMontageschiene Then
-                            For Each _modul As PVModul In PvModule
+                            For Each _modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                                 If Not _modul.hatUnterenNachbar Then
                                     anzahl += 1
                                 End If
@@ -214,7 +214,7 @@ Namespace LANDANEX.Modulfeld
                         End If
                     End If
                 Else
-                    For Each _modul As PVModul In PvModule
+                    For Each _modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                         If Not _modul.hatUnterenNachbar Then
                             anzahl += 1
                         End If
@@ -229,9 +229,9 @@ Namespace LANDANEX.Modulfeld
         ''' <summary>
         ''' A new list is built on every call, so changes to it do not affect the field.
         ''' </summary>
-        Public ReadOnly Property FehlerhafteModule As List(Of PVModul)
+        Public ReadOnly Property FehlerhafteModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Get
-                Dim list As New List(Of PVModul)
+                Dim list As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 For Each mod1 In PvModule
                     If mod1.HasError Then
                         list.Add(mod1)
@@ -298,39 +298,39 @@ Namespace LANDANEX.Modulfeld
         ''' Extends rails at the edge shared by p_Modul in one direction. A module already extended
         ''' in that direction is ignored, so repeated calls do not lengthen rails twice.
         ''' </summary>
-        Public Overrides Sub schienenVerlaengern(p_Modul As PVModul, p_Richtung As Galnelio.Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Galnelio.Typ.Richtung)
             Dim modulFeld As ModulField
             Dim bereitsVerlaengert As Boolean
-            Dim moduleGleicherKante As List(Of PVModul)
-            Dim moduleRestlich As List(Of PVModul)
-            Dim relevanteModule As List(Of PVModul)
+            Dim moduleGleicherKante As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim moduleRestlich As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim relevanteModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim modulFeldId As Integer
 
             bereitsVerlaengert = False
             Select Case p_Richtung
                 Case Galnelio.Typ.Richtung.LINKS
-                    For Each verlaengertesModul As PVModul In nachLinksVerlaengertePvms
+                    For Each verlaengertesModul As Galnelio.Dachzeichnung.Controls.PVModul In nachLinksVerlaengertePvms
                         If verlaengertesModul.ID = p_Modul.ID Then
                             bereitsVerlaengert = True
                             Exit For
                         End If
                     Next
                 Case Galnelio.Typ.Richtung.RECHTS
-                    For Each verlaengertesModul As PVModul In nachRechtsVerlaengertePvms
+                    For Each verlaengertesModul As Galnelio.Dachzeichnung.Controls.PVModul In nachRechtsVerlaengertePvms
                         If verlaengertesModul.ID = p_Modul.ID Then
                             bereitsVerlaengert = True
                             Exit For
                         End If
                     Next
                 Case Galnelio.Typ.Richtung.UNTEN
-                    For Each verlaengertesModul As PVModul In nachUntenVerlaengertePvms
+                    For Each verlaengertesModul As Galnelio.Dachzeichnung.Controls.PVModul In nachUntenVerlaengertePvms
                         If verlaengertesModul.ID = p_Modul.ID Then
                             bereitsVerlaengert = True
                             Exit For
                         End If
                     Next
                 Case Galnelio.Typ.Richtung.OBEN
-                    For Each verlaengertesModul As PVModul In nachObenVerlaengertePvms
+                    For Each verlaengertesModul As Galnelio.Dachzeichnung.Controls.PVModul In nachObenVerlaengertePvms
                         If verlaengertesModul.ID = p_Modul.ID Then
                             bereitsVerlaengert = True
                             Exit For
@@ -342,13 +342,13 @@ Namespace LANDANEX.Modulfeld
                 Return
             End If
 
-            moduleRestlich = New List(Of PVModul)
-            moduleGleicherKante = New List(Of PVModul)
+            moduleRestlich = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            moduleGleicherKante = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, moduleGleicherKante, moduleRestlich)
 
-            relevanteModule = New List(Of PVModul)
-            For Each kantenModul As PVModul In moduleGleicherKante
-                Dim relevantesModul As PVModul = CType(getModul(kantenModul.ID), PVModul)
+            relevanteModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            For Each kantenModul As Galnelio.Dachzeichnung.Controls.PVModul In moduleGleicherKante
+                Dim relevantesModul As Galnelio.Dachzeichnung.Controls.PVModul = CType(getModul(kantenModul.ID), Galnelio.Dachzeichnung.Controls.PVModul)
                 If istModulRelevantZumVerlaengern(relevantesModul, p_Richtung) Then
                     relevanteModule.Add(relevantesModul)
                 End If
@@ -368,7 +368,7 @@ Namespace LANDANEX.Modulfeld
 
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(relevanteModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
-            For Each modul As PVModul In relevanteModule
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In relevanteModule
                 modul.HasError = False
             Next
 
@@ -422,7 +422,7 @@ Namespace LANDANEX.Modulfeld
 
                 ' Reached only when no roof construction lies under the field. Every module is
                 ' then flagged as faulty.
-                For Each modul As PVModul In PvModule
+                For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                     modul.HasError = True
                 Next
             Catch ex As Exception
@@ -430,7 +430,7 @@ Namespace LANDANEX.Modulfeld
             End Try
         End Sub
 
-        Private Sub DachhakenSelecktieren(p_Dks As List(Of Dachkonstruktion))
+        Private Sub DachhakenSelecktieren(p_Dks As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion))
             Dim maxAbstand As Decimal = Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(ModulausrichtungHochkant)
             Dim istTrapezblech As Boolean = False
 
@@ -464,8 +464,8 @@ Namespace LANDANEX.Modulfeld
         ''' Every rail that is not a base rail is treated as a module rail. The lists are appended
         ''' to, not replaced.
         ''' </summary>
-        Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As List(Of Rail), p_bfm As List(Of RafterPoint))
-            For Each schiene As Rail In p_schienen
+        Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
+            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In p_schienen
                 If schiene.ArtDerSchiene = enumArtDerSchiene.Grundschiene Then
                     GrundSchienen.Add(schiene)
                 Else
@@ -522,21 +522,21 @@ Namespace LANDANEX.Modulfeld
         ''' placed on a trial basis so the largest gap between them can be measured. When that gap
         ''' is under 40 cm, the rails are rebuilt with half the spacing.
         ''' </summary>
-        Private Sub setzeGrundSchienenParalellZurDk(DkUnter As List(Of Dachkonstruktion))
+        Private Sub setzeGrundSchienenParalellZurDk(DkUnter As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion))
             GestellsystemFunktionen.setzeGrundSchienenParalellZurDk(GrundSchienen, PvModule, DkUnter, MaximaleBreite_m, MaximaleHoehe_m, Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(ModulausrichtungHochkant), Gestellsystem.SchienenbreiteZweindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 0)
             If Me.GrundSchienen.Count < Me.DachKonstruktionen.Count Then
                 Me.setzeBefestigungsmittel()
 
                 Dim groessterAbstandBefestigungspunkt As Double = 0
-                For Each grund As Rail In Me.GrundSchienen
-                    Dim bfmPunkte As List(Of RafterPoint)
+                For Each grund As Galnelio.Dachzeichnung.Controls.Rail In Me.GrundSchienen
+                    Dim bfmPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
                     Dim kordinatenPunkte As New List(Of Double)
                     If grund.istHorizontal Then
                         ' A point belongs to a horizontal rail when its top lies within 10 cm of
                         ' the rail's top and it overlaps the rail's horizontal span. It is
                         ' measured at its centre, left plus half its size.
                         bfmPunkte = BefestigungsPunkte.FindAll(Function(bfm) bfm.Selected AndAlso Math.Abs(bfm.Top_cm - grund.Top_cm) < 10 AndAlso bfm.Right_cm > grund.Left_cm AndAlso bfm.Left_cm < grund.Right_cm)
-                        For Each bfmPunkt As RafterPoint In bfmPunkte
+                        For Each bfmPunkt As Galnelio.Dachzeichnung.Controls.RafterPoint In bfmPunkte
                             If bfmPunkt.Selected Then
                                 kordinatenPunkte.Add(bfmPunkt.Left_cm + bfmPunkt.PointSize * 0.5)
                             End If
@@ -547,7 +547,7 @@ Namespace LANDANEX.Modulfeld
 
                     Else
                         bfmPunkte = BefestigungsPunkte.FindAll(Function(bfm) bfm.Selected AndAlso Math.Abs(bfm.Left_cm - grund.Left_cm) < 10 AndAlso bfm.Bottom_cm > grund.Top_cm AndAlso bfm.Top_cm < grund.Bottom_cm)
-                        For Each bfmPunkt As RafterPoint In bfmPunkte
+                        For Each bfmPunkt As Galnelio.Dachzeichnung.Controls.RafterPoint In bfmPunkte
                             If bfmPunkt.Selected Then
                                 kordinatenPunkte.Add(bfmPunkt.Top_cm + bfmPunkt.PointSize * 0.5)
                             End If
@@ -612,9 +612,9 @@ Namespace LANDANEX.Modulfeld
 
                 Call setzeGrundSchienenFrei()
             Else
-                Dim dksUnterFeld As New List(Of Dachkonstruktion)
+                Dim dksUnterFeld As New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
-                For Each dk As Dachkonstruktion In DachKonstruktionen
+                For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DachKonstruktionen
                     ' Only roof constructions inside the field's span, with 2 cm tolerance and
                     ' matching the construction direction, count as lying under the field. Field
                     ' edges in metres are scaled to centimetres.
@@ -648,9 +648,9 @@ Namespace LANDANEX.Modulfeld
                   Gestellsystem.KragarmZweidimensional_m, getHakenProQmTheoretisch(), Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(ModulausrichtungHochkant), _
                     GeneratorFlaeche_m2, getBreiteRandbereichVertikal_m(), getHoeheRandbereichHorizontal_m())
             Else
-                Dim leere_dks As New List(Of Dachkonstruktion)
+                Dim leere_dks As New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
-                For Each dk As Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach
+                For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach
                     ' Only constructions of the same kind as the first one under the field are
                     ' used. This requires DachKonstruktionen to be non-empty.
                     If dk.ArtDerDachkonstruktion <> DachKonstruktionen(0).ArtDerDachkonstruktion Then
@@ -688,9 +688,9 @@ Namespace LANDANEX.Modulfeld
         ''' </summary>
         Private Sub kragArmPruefen()
             Dim SchraubenMussOberhalbDerGrundSchieneSein As Boolean
-            Dim listAlleSchienen As List(Of Rail)
+            Dim listAlleSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
-            listAlleSchienen = New List(Of Rail)
+            listAlleSchienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             listAlleSchienen.AddRange(GrundSchienen)
             listAlleSchienen.AddRange(ModultraegerSchienen)
 
@@ -718,7 +718,7 @@ Namespace LANDANEX.Modulfeld
         ''' neighbour lists on every module are rebuilt here and then read by
         ''' erzeugeZusammenhaengendesFeld.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+        Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
             Dim margin As Double = 0.01
             ' The allowed gap is widened by 1 % so a gap exactly at the configured spacing still
             ' counts despite rounding. Example: 20 mm becomes 20.2 mm.
@@ -727,14 +727,14 @@ Namespace LANDANEX.Modulfeld
 
             ' Neighbour lists are reset first so stale links from an earlier grouping run do not
             ' merge fields.
-            For Each modul As PVModul In p_ListeModule
-                modul.LinkeNachbarn = New List(Of PVModul)
-                modul.RechteNachbarn = New List(Of PVModul)
-                modul.ObereNachbarn = New List(Of PVModul)
-                modul.UntereNachbarn = New List(Of PVModul)
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
+                modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                modul.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                modul.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Next
 
-            For Each modul As PVModul In p_ListeModule
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 Dim moduleLeft As Double
                 Dim moduleRight As Double
                 Dim moduleTop As Double
@@ -745,7 +745,7 @@ Namespace LANDANEX.Modulfeld
                 moduleTop = modul.PositionInMM.Y
                 moduleBottom = modul.PositionInMM.Y + modul.sizeInMM.Height
 
-                For Each curModul As PVModul In p_ListeModule
+                For Each curModul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                     Dim currModulLeft As Double
                     Dim currModulTop As Double
                     Dim currModulRight As Double
@@ -811,7 +811,7 @@ Namespace LANDANEX.Modulfeld
                 Next
             Next
 
-            Dim listModulFelder = New List(Of PVModul)
+            Dim listModulFelder = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
             listModulFelder.AddRange(p_ListeModule)
             Dim _block As List(Of IModulFeld) = Nothing
@@ -819,13 +819,13 @@ Namespace LANDANEX.Modulfeld
             ' The first unassigned module seeds a new field, and all members of that field are
             ' then removed. The loop ends only when every module has been assigned.
             Do While listModulFelder.Count > 0
-                Dim modulFeldZusammen = New List(Of PVModul)
+                Dim modulFeldZusammen = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
                 modulFeldZusammen = erzeugeZusammenhaengendesFeld(listModulFelder(0), modulFeldZusammen)
 
                 If _block Is Nothing Then _block = New List(Of IModulFeld)
                 _block.Add(New KlemmsystemZweilagig(modulFeldZusammen, r_dach.RoofElemente1, r_dach.DatenZeichnung))
-                For Each modul As PVModul In modulFeldZusammen
+                For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In modulFeldZusammen
                     listModulFelder.Remove(modul)
                 Next
             Loop
@@ -840,14 +840,14 @@ Namespace LANDANEX.Modulfeld
         ''' neighbour there as exactly aligned. A neighbour is added before recursing into it, which
         ''' stops cycles. Recursion depth can reach the size of the field.
         ''' </summary>
-        Protected Shared Function erzeugeZusammenhaengendesFeld(p_PVMdul As PVModul, p_ZusamemnHaengendeModule As List(Of PVModul)) As List(Of PVModul)
+        Protected Shared Function erzeugeZusammenhaengendesFeld(p_PVMdul As Galnelio.Dachzeichnung.Controls.PVModul, p_ZusamemnHaengendeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)) As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             If Not p_ZusamemnHaengendeModule.Contains(p_PVMdul) Then
                 p_ZusamemnHaengendeModule.Add(p_PVMdul)
             End If
 
             If p_PVMdul.LiegtLinkerNachbarExakInDerFlucht Then
 
-                For Each linkerModul As PVModul In p_PVMdul.LinkeNachbarn
+                For Each linkerModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.LinkeNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(linkerModul) Then
                         p_ZusamemnHaengendeModule.Add(linkerModul)
                         p_ZusamemnHaengendeModule = erzeugeZusammenhaengendesFeld(linkerModul, p_ZusamemnHaengendeModule)
@@ -858,7 +858,7 @@ Namespace LANDANEX.Modulfeld
 
             If p_PVMdul.LiegtRechterNachbarExakInDerFlucht Then
 
-                For Each rechterModul As PVModul In p_PVMdul.RechteNachbarn
+                For Each rechterModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.RechteNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(rechterModul) Then
                         p_ZusamemnHaengendeModule.Add(rechterModul)
                         p_ZusamemnHaengendeModule = erzeugeZusammenhaengendesFeld(rechterModul, p_ZusamemnHaengendeModule)
@@ -868,7 +868,7 @@ Namespace LANDANEX.Modulfeld
             End If
 
             If p_PVMdul.LiegtObererNachbarExakInDerFlucht Then
-                For Each oberModul As PVModul In p_PVMdul.ObereNachbarn
+                For Each oberModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.ObereNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(oberModul) Then
                         p_ZusamemnHaengendeModule.Add(oberModul)
                         p_ZusamemnHaengendeModule = erzeugeZusammenhaengendesFeld(oberModul, p_ZusamemnHaengendeModule)
@@ -877,7 +877,7 @@ Namespace LANDANEX.Modulfeld
             End If
 
             If p_PVMdul.LiegtUntererNachbarExakInDerFlucht Then
-                For Each unterModul As PVModul In p_PVMdul.UntereNachbarn
+                For Each unterModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.UntereNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(unterModul) Then
                         p_ZusamemnHaengendeModule.Add(unterModul)
                         p_ZusamemnHaengendeModule = erzeugeZusammenhaengendesFeld(unterModul, p_ZusamemnHaengendeModule)
@@ -892,13 +892,13 @@ Namespace LANDANEX.Modulfeld
         ''' Portrait and landscape modules are grouped separately with their own gaps, so they never
         ''' share a field. Portrait fields come first in the result.
         ''' </summary>
-        Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
-            Dim querModule As New List(Of PVModul)
-            Dim hochkantModule As New List(Of PVModul)
+        Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+            Dim querModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim hochkantModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim hochKantFelder As ICollection(Of IModulFeld)
             Dim querFelder As ICollection(Of IModulFeld)
 
-            For Each module1 As PVModul In p_ListeModule
+            For Each module1 As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If module1.Hochkant Then
                     hochkantModule.Add(module1)
                 Else

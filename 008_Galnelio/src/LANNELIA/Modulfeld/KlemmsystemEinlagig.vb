@@ -14,11 +14,11 @@ Namespace LANNELIA.Modulfeld
     Public Class KlemmsystemEinlagig
         Inherits StatischesModulfeld
 
-        Private m_Schienen As List(Of Rail)
-        Private m_BefestigungsPunkte As List(Of RafterPoint)
+        Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
-            Dim ModuleZumPruefen As List(Of PVModul)
+            Dim ModuleZumPruefen As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' Without rails there is nothing to extend, and module error flags are left unchanged.
             If Schienen.Count <> 0 Then
                 Dim useNewBfp As Boolean = Me.DachKonstruktionenAusrichtungVertikal
@@ -72,22 +72,22 @@ Namespace LANNELIA.Modulfeld
 
         Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
             Dim AktuellesModulFeld As ModulField
-            Dim PvModuleAufUeberstand As List(Of PVModul)
-            Dim PvModuleDieVerlaengertWerden As List(Of PVModul)
-            Dim PvModuleAufFeldVerlaengern As List(Of PVModul)
+            Dim PvModuleAufUeberstand As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim PvModuleDieVerlaengertWerden As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim PvModuleAufFeldVerlaengern As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim useByHorizontalLattenAbstand As Boolean
-            Dim Dachhaken As List(Of Dachkonstruktion)
+            Dim Dachhaken As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
             Dim ModulFeldID As Integer
 
-            PvModuleDieVerlaengertWerden = New List(Of PVModul)
-            PvModuleAufUeberstand = New List(Of PVModul)
+            PvModuleDieVerlaengertWerden = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            PvModuleAufUeberstand = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Me.RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, PvModuleAufUeberstand, PvModuleDieVerlaengertWerden)
-            PvModuleAufFeldVerlaengern = New List(Of PVModul)
+            PvModuleAufFeldVerlaengern = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
             For Each Modul In PvModuleAufUeberstand
                 ' Looks up this field's own instance by ID, so the overhang correction and error
                 ' flags act on the modules of this field.
-                Dim ModulDavor As PVModul = Me.getModul(Modul.ID)
+                Dim ModulDavor As Galnelio.Dachzeichnung.Controls.PVModul = Me.getModul(Modul.ID)
                 If Me.istModulRelevantZumVerlaengern(ModulDavor, p_Richtung) Then PvModuleAufFeldVerlaengern.Add(ModulDavor)
             Next
 
@@ -116,7 +116,7 @@ Namespace LANNELIA.Modulfeld
                 Modul.HasError = False
             Next
 
-            Dachhaken = New List(Of Dachkonstruktion)
+            Dachhaken = New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
             ' Collects roof structures of the same kind whose extent lies within the field widened
             ' by AbstandDK_cm on each side, with 1 cm slack. For example, Links_m 2.0 and a
             ' spacing of 60 cm give a left bound of 140 cm.
@@ -200,28 +200,28 @@ Namespace LANNELIA.Modulfeld
             Me.BefestigungsPunkte.AddRange(p_bfm)
         End Sub
 
-        Public Property Schienen() As List(Of Rail)
+        Public Property Schienen() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
                 ' Never returns Nothing. A list set to Nothing is replaced by an empty one on the
                 ' next read.
                 If m_Schienen Is Nothing Then
-                    m_Schienen = New List(Of Rail)
+                    m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                 End If
                 Return m_Schienen
             End Get
-            Set(ByVal value As List(Of Rail))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_Schienen = value
             End Set
         End Property
 
-        Public Property BefestigungsPunkte() As List(Of RafterPoint)
+        Public Property BefestigungsPunkte() As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Get
                 If m_BefestigungsPunkte Is Nothing Then
-                    m_BefestigungsPunkte = New List(Of RafterPoint)
+                    m_BefestigungsPunkte = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
                 End If
                 Return m_BefestigungsPunkte
             End Get
-            Set(ByVal value As List(Of RafterPoint))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
                 m_BefestigungsPunkte = value
             End Set
         End Property
@@ -234,7 +234,7 @@ Namespace LANNELIA.Modulfeld
             End Get
         End Property
 
-        Private ReadOnly Property DachKonstruktionen() As List(Of Dachkonstruktion)
+        Private ReadOnly Property DachKonstruktionen() As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
             Get
                 ' Must branch the same way as DachKonstruktionenAusrichtungVertikal. The first two
                 ' cases give vertical structures and the rest give horizontal ones.
@@ -320,13 +320,13 @@ Namespace LANNELIA.Modulfeld
         Public ReadOnly Property anzahlBefestigungsmittel() As Integer
             Get
                 ' Only selected points count. Unselected candidates stay in the list for drawing.
-                Return Me.BefestigungsPunkte.FindAll(Function(bfp As RafterPoint) bfp.Selected).Count
+                Return Me.BefestigungsPunkte.FindAll(Function(bfp As Galnelio.Dachzeichnung.Controls.RafterPoint) bfp.Selected).Count
             End Get
         End Property
 
-        Public ReadOnly Property FehlerhafteModule() As List(Of PVModul)
+        Public ReadOnly Property FehlerhafteModule() As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Get
-                Dim mydat As New List(Of PVModul)
+                Dim mydat As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 For Each m In Me.PvModule
                     If m.HasError Then
                         mydat.Add(m)
@@ -345,11 +345,11 @@ Namespace LANNELIA.Modulfeld
         ''' <summary>
         ''' Private, so instances are only created by the grouping method of this class.
         ''' </summary>
-        Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
 
-        Private Sub DachhakenSelecktieren(ByVal p_Dks As List(Of Dachkonstruktion))
+        Private Sub DachhakenSelecktieren(ByVal p_Dks As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion))
             GestellsystemFunktionen.selectiereBefestigungspunkte(Me.BefestigungsPunkte, Me.Schienen, p_Dks, Me.RoofElemente, _
                                 CDec(Me.AbstandDK_cm), CDec(Me.HakenProQm), Me.Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(Me.ModulausrichtungHochkant), _
                                 CDec(Me.GeneratorFlaeche_m2), CDec(Me.getBreiteRandbereichVertikal_m()), CDec(Me.getHoeheRandbereichHorizontal_m()), False, True, False)
@@ -361,7 +361,7 @@ Namespace LANNELIA.Modulfeld
 
             Dim mfBool As Boolean
 
-            Dim ModuleZumPruefen As List(Of PVModul)
+            Dim ModuleZumPruefen As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
             mfBool = True
             ' mfBool is False on a PFETTENDACH roof unless HochsickenAnzeigen is set and the
@@ -386,14 +386,14 @@ Namespace LANNELIA.Modulfeld
         End Sub
 
         Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As System.Collections.Generic.ICollection(Of IModulFeld)
-            Dim ListeQuerModule As List(Of PVModul)
-            Dim ListeHochkantModule As List(Of PVModul)
+            Dim ListeQuerModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim ListeHochkantModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim ListeZusammengefasst As List(Of IModulFeld)
             Dim erstelteHochkantModulfelder As ICollection(Of IModulFeld)
             Dim erstelteQuerModulfelder As ICollection(Of IModulFeld)
 
-            ListeQuerModule = New List(Of PVModul)
-            ListeHochkantModule = New List(Of PVModul)
+            ListeQuerModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            ListeHochkantModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
             'Getrennte Hochkant- und Querliste erzeugen
 
@@ -437,10 +437,10 @@ Namespace LANNELIA.Modulfeld
             ' grouping never carry over. Only modules from the same orientation list can become
             ' neighbours.
             For Each m In p_ListeModule
-                m.LinkeNachbarn = New List(Of PVModul)()
-                m.RechteNachbarn = New List(Of PVModul)()
-                m.ObereNachbarn = New List(Of PVModul)()
-                m.UntereNachbarn = New List(Of PVModul)()
+                m.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+                m.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+                m.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+                m.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
             Next
 
             Dim links As Double
@@ -534,9 +534,9 @@ Namespace LANNELIA.Modulfeld
                 Next
             Next
 
-            Dim unverarbeiteteModule As List(Of PVModul)
+            Dim unverarbeiteteModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
-            unverarbeiteteModule = New List(Of PVModul)
+            unverarbeiteteModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             unverarbeiteteModule.AddRange(p_ListeModule)
 
             ' Stays Nothing when no modules are passed in. The caller checks for this before
@@ -547,9 +547,9 @@ Namespace LANNELIA.Modulfeld
             ' builds one module field from it. It then removes all members of that field from the
             ' pending list.
             Do While unverarbeiteteModule.Count > 0
-                Dim zusammenhaengendeModule As List(Of PVModul)
+                Dim zusammenhaengendeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
-                zusammenhaengendeModule = New List(Of PVModul)
+                zusammenhaengendeModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 zusammenhaengendeModule = PVscout.Gestellsystem.StatischesModulfeld.erzeugeZusammenhaengendesFeld(unverarbeiteteModule(0), zusammenhaengendeModule)
 
                 If r Is Nothing Then

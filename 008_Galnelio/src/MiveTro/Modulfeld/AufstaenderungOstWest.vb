@@ -169,7 +169,7 @@ Public Class AufstaenderungOstWest
 								   ByVal VertikalAbstand_m As Single, _
 								   ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single)
 
-		Dim zusammenhaengendeFelder As New SortedDictionary(Of Double, List(Of Strecke))
+		Dim zusammenhaengendeFelder As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
 
 		' One fifth of the effective module width, in mm. For example, a width of 1.0 m gives 200
@@ -187,14 +187,14 @@ Public Class AufstaenderungOstWest
 				Y_Oben_mm = CDbl(reihe.Y_Oben_mm + trapezbreite_mm)
 				Y_Unten_mm = CDbl(reihe.Y_Unten_mm - trapezbreite_mm - SchienenbreiteEindimensional_m * 1000)
 				If Not zusammenhaengendeFelder.ContainsKey(Y_Oben_mm) Then
-					zusammenhaengendeFelder.Add(Y_Oben_mm, New List(Of Strecke))
+					zusammenhaengendeFelder.Add(Y_Oben_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
 				End If
 				If Not zusammenhaengendeFelder.ContainsKey(Y_Unten_mm) Then
-					zusammenhaengendeFelder.Add(Y_Unten_mm, New List(Of Strecke))
+					zusammenhaengendeFelder.Add(Y_Unten_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
 				End If
 				' Each rail reaches 100 mm past the row on both sides.
-				zusammenhaengendeFelder(Y_Oben_mm).Add(New Strecke(reihe.X_Links_mm - 100, reihe.X_Rechts_mm + 100))
-				zusammenhaengendeFelder(Y_Unten_mm).Add(New Strecke(reihe.X_Links_mm - 100, reihe.X_Rechts_mm + 100))
+				zusammenhaengendeFelder(Y_Oben_mm).Add(New Galnelio.Dachzeichnung.Strecke(reihe.X_Links_mm - 100, reihe.X_Rechts_mm + 100))
+				zusammenhaengendeFelder(Y_Unten_mm).Add(New Galnelio.Dachzeichnung.Strecke(reihe.X_Links_mm - 100, reihe.X_Rechts_mm + 100))
 
 			Next
 		Next
@@ -202,8 +202,8 @@ Public Class AufstaenderungOstWest
 
 		' Segments on the same y are passed together to Strecke.bildeStrecken, so rows sharing a
 		' rail line are handled as one line.
-		For Each linie As KeyValuePair(Of Double, List(Of Strecke)) In zusammenhaengendeFelder
-			For Each feld As Strecke In Strecke.bildeStrecken(linie.Value)
+		For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In zusammenhaengendeFelder
+			For Each feld As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
 				Dim schienenpunkt As PointF
 				' Values in mm become cm here. The rail width in m times 100 also gives cm.
 				schienenpunkt = New PointF((feld.Start / 10), (linie.Key / 10))
@@ -392,7 +392,7 @@ Public Class AufstaenderungOstWest
 	Private Function setzeBodenschienen(ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single) As List(Of Rail)
 		Dim erg As New List(Of Rail)
 
-		Dim zusammenhaengendeFelder As New SortedDictionary(Of Double, List(Of Strecke))
+		Dim zusammenhaengendeFelder As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 		' Half of the rail width plus spacing, in mm. For example, (0.04 + 0.02) * 500 gives 30
 		' mm, and rails shift left by this amount.
 		Dim A_mm As Single = (SchienenbreiteEindimensional_m + HorizontalAbstand_m) * 500
@@ -404,15 +404,15 @@ Public Class AufstaenderungOstWest
 				' columns share one rail. Right lines are not snapped.
 				X_Links_mm = findeKey(New List(Of Double)(zusammenhaengendeFelder.Keys), spalte.X_Links_mm - A_mm, 2)
 				X_Rechts_mm = spalte.X_Rechts_mm - A_mm
-				If Not zusammenhaengendeFelder.ContainsKey(X_Links_mm) Then zusammenhaengendeFelder.Add(X_Links_mm, New List(Of Strecke))
-				If Not zusammenhaengendeFelder.ContainsKey(X_Rechts_mm) Then zusammenhaengendeFelder.Add(X_Rechts_mm, New List(Of Strecke))
-				zusammenhaengendeFelder.Item(X_Links_mm).Add(New Strecke(spalte.Y_Oben_mm, spalte.Y_Unten_mm))
-				zusammenhaengendeFelder.Item(X_Rechts_mm).Add(New Strecke(spalte.Y_Oben_mm, spalte.Y_Unten_mm))
+				If Not zusammenhaengendeFelder.ContainsKey(X_Links_mm) Then zusammenhaengendeFelder.Add(X_Links_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
+				If Not zusammenhaengendeFelder.ContainsKey(X_Rechts_mm) Then zusammenhaengendeFelder.Add(X_Rechts_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
+				zusammenhaengendeFelder.Item(X_Links_mm).Add(New Galnelio.Dachzeichnung.Strecke(spalte.Y_Oben_mm, spalte.Y_Unten_mm))
+				zusammenhaengendeFelder.Item(X_Rechts_mm).Add(New Galnelio.Dachzeichnung.Strecke(spalte.Y_Oben_mm, spalte.Y_Unten_mm))
 			Next
 		Next
 
-		For Each linie As KeyValuePair(Of Double, List(Of Strecke)) In zusammenhaengendeFelder
-			For Each feld As Strecke In Strecke.bildeStrecken(linie.Value)
+		For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In zusammenhaengendeFelder
+			For Each feld As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
 				Dim schienenpunkt As PointF
 				schienenpunkt = New PointF((linie.Key / 10), (feld.Start / 10))
 				Dim schienengroesse = New SizeF(SchienenbreiteEindimensional_m * 100, (feld.Laenge / 10))

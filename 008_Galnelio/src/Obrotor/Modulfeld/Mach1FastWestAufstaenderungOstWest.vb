@@ -213,7 +213,7 @@ Namespace Obrotor.Modulfeld
         ''' bracket runs from a unit's right edge over HorizontalAbstand.
         ''' </summary>
         Private Sub setzeREIV()
-            Dim listeReihenNachStartPositionNachY_mm As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim listeReihenNachStartPositionNachY_mm As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             ' This is half the rail width in mm: 0.04 m gives 20 mm.
             Dim _abstandMin_mm As Single = CSng(Gestellsystem.SchienenbreiteEindimensional_m * 500)
             Dim _startMin_mm As Single = CSng(Gestellsystem.VertikalAbstand_m(False) * 1000)
@@ -229,22 +229,22 @@ Namespace Obrotor.Modulfeld
                     For index As Integer = 0 To reihe.Einheiten.Count - 2
                         Dim einheit As GeneratorEinheitControl = CType(reihe.Einheiten(index), GeneratorEinheitControl)
                         If Not listeReihenNachStartPositionNachY_mm.ContainsKey(startPos_mm) Then
-                            listeReihenNachStartPositionNachY_mm.Add(startPos_mm, New List(Of Strecke))
+                            listeReihenNachStartPositionNachY_mm.Add(startPos_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
                         If Not listeReihenNachStartPositionNachY_mm.ContainsKey(endPos_mm) Then
-                            listeReihenNachStartPositionNachY_mm.Add(endPos_mm, New List(Of Strecke))
+                            listeReihenNachStartPositionNachY_mm.Add(endPos_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
                         Dim buegelLaenge_mm As Double = CDbl(Gestellsystem.HorizontalAbstand_m(False) * 1000)
-                        listeReihenNachStartPositionNachY_mm(startPos_mm).Add(New Strecke(einheit.Right_cm * 10, einheit.Right_cm * 10 + buegelLaenge_mm))
-                        listeReihenNachStartPositionNachY_mm(endPos_mm).Add(New Strecke(einheit.Right_cm * 10, einheit.Right_cm * 10 + buegelLaenge_mm))
+                        listeReihenNachStartPositionNachY_mm(startPos_mm).Add(New Galnelio.Dachzeichnung.Strecke(einheit.Right_cm * 10, einheit.Right_cm * 10 + buegelLaenge_mm))
+                        listeReihenNachStartPositionNachY_mm(endPos_mm).Add(New Galnelio.Dachzeichnung.Strecke(einheit.Right_cm * 10, einheit.Right_cm * 10 + buegelLaenge_mm))
                     Next
                 Next
             Next
             ' Each segment that Strecke.bildeStrecken returns for a Y key becomes one bracket as
             ' wide as the rail, converted from mm to cm.
-            For Each paarReihenStart As KeyValuePair(Of Double, List(Of Strecke)) In listeReihenNachStartPositionNachY_mm
-                Dim ListeBuegelAbnehmerStrecken As List(Of Strecke) = Strecke.bildeStrecken(paarReihenStart.Value)
-                For Each abschnitt As Strecke In ListeBuegelAbnehmerStrecken
+            For Each paarReihenStart As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In listeReihenNachStartPositionNachY_mm
+                Dim ListeBuegelAbnehmerStrecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(paarReihenStart.Value)
+                For Each abschnitt As Galnelio.Dachzeichnung.Strecke In ListeBuegelAbnehmerStrecken
                     Dim startPos_cm As New PointF(CSng(abschnitt.Start / 10), CSng(paarReihenStart.Key / 10))
                     Dim p_Size As New SizeF(CSng(abschnitt.Laenge / 10), CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100))
                     erzeugeREIVanPos(startPos_cm, p_Size, BuegelVariante.eine)
@@ -306,7 +306,7 @@ Namespace Obrotor.Modulfeld
         ''' also gives 6130, so both rows share that rail.
         ''' </summary>
         Private Sub setzeBodenschienen(SchienenbreiteEindimensional_m As Single, VertikalAbstand_m As Single, RoofElemente As Galnelio.Dachzeichnung.RoofElemente, faktorSkalierung As Single)
-            Dim listeReihenNachStartPositionNachY_mm As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim listeReihenNachStartPositionNachY_mm As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             Dim _abstandMin_mm As Single = SchienenbreiteEindimensional_m * 500
             Dim _startMin_mm As Single = VertikalAbstand_m * 500
             Dim rasterToleranz_mm As Double = 2
@@ -320,18 +320,18 @@ Namespace Obrotor.Modulfeld
                     startPos_mm = findeKey(New List(Of Double)(listeReihenNachStartPositionNachY_mm.Keys), reihe.Y_Oben_mm - _abstandMin_mm - _startMin_mm, rasterToleranz_mm)
                     endPos_mm = reihe.Y_Unten_mm + _startMin_mm - _abstandMin_mm
                     If Not listeReihenNachStartPositionNachY_mm.ContainsKey(startPos_mm) Then
-                        listeReihenNachStartPositionNachY_mm.Add(startPos_mm, New List(Of Strecke))
+                        listeReihenNachStartPositionNachY_mm.Add(startPos_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
                     If Not listeReihenNachStartPositionNachY_mm.ContainsKey(endPos_mm) Then
-                        listeReihenNachStartPositionNachY_mm.Add(endPos_mm, New List(Of Strecke))
+                        listeReihenNachStartPositionNachY_mm.Add(endPos_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
-                    listeReihenNachStartPositionNachY_mm(startPos_mm).Add(New Strecke(reihe.X_Links_mm, reihe.X_Rechts_mm))
-                    listeReihenNachStartPositionNachY_mm(endPos_mm).Add(New Strecke(reihe.X_Links_mm, reihe.X_Rechts_mm))
+                    listeReihenNachStartPositionNachY_mm(startPos_mm).Add(New Galnelio.Dachzeichnung.Strecke(reihe.X_Links_mm, reihe.X_Rechts_mm))
+                    listeReihenNachStartPositionNachY_mm(endPos_mm).Add(New Galnelio.Dachzeichnung.Strecke(reihe.X_Links_mm, reihe.X_Rechts_mm))
                 Next
             Next
-            For Each paarReihenStart As KeyValuePair(Of Double, List(Of Strecke)) In listeReihenNachStartPositionNachY_mm
-                Dim ListeBodenschieneStrecken As List(Of Strecke) = Strecke.bildeStrecken(paarReihenStart.Value)
-                For Each abschnitt As Strecke In ListeBodenschieneStrecken
+            For Each paarReihenStart As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In listeReihenNachStartPositionNachY_mm
+                Dim ListeBodenschieneStrecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(paarReihenStart.Value)
+                For Each abschnitt As Galnelio.Dachzeichnung.Strecke In ListeBodenschieneStrecken
                     Dim schiene As Rail = Nothing
                     ' Keys and segments are in mm; the rail is placed in cm.
                     Dim startPos_cm As New PointF(CSng(abschnitt.Start / 10), CSng(paarReihenStart.Key / 10))
@@ -354,7 +354,7 @@ Namespace Obrotor.Modulfeld
         ''' Strecke.bildeStrecken.
         ''' </summary>
         Private Sub setzeModultragschienen()
-            Dim listeNachX_cm As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim listeNachX_cm As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             Dim modultraegerLaenge_cm As Double = 50
 
             For Each spalten As List(Of ModulSpalte) In ModulSpaltenVonLinks.Values
@@ -362,34 +362,34 @@ Namespace Obrotor.Modulfeld
                     ' je Spalte eine Tragschiene am rechten und eine am linken Rand
                     Dim schienePosRechts_cm As Double = spalte.X_Rechts_mm / 10 - CDbl(Gestellsystem.SchienenbreiteEindimensional_m * 100)
                     Dim schienePosLinks_cm As Double = spalte.X_Links_mm / 10
-                    If Not listeNachX_cm.ContainsKey(schienePosRechts_cm) Then listeNachX_cm.Add(schienePosRechts_cm, New List(Of Strecke))
-                    If Not listeNachX_cm.ContainsKey(schienePosLinks_cm) Then listeNachX_cm.Add(schienePosLinks_cm, New List(Of Strecke))
+                    If Not listeNachX_cm.ContainsKey(schienePosRechts_cm) Then listeNachX_cm.Add(schienePosRechts_cm, New List(Of Galnelio.Dachzeichnung.Strecke))
+                    If Not listeNachX_cm.ContainsKey(schienePosLinks_cm) Then listeNachX_cm.Add(schienePosLinks_cm, New List(Of Galnelio.Dachzeichnung.Strecke))
                     For Each modul As PVModul In spalte.PVModule
                         ' Top and bottom modules are recognised within 1 cm. A column of a single
                         ' module matches only the top case and gets just the piece at its top.
                         If Math.Abs(modul.Top_cm - spalte.Y_Oben_mm / 10) <= 1 Then
                             ' ist das modul das oberste
-                            listeNachX_cm(schienePosRechts_cm).Add(New Strecke(modul.Top_cm, modul.Top_cm + modultraegerLaenge_cm))
-                            listeNachX_cm(schienePosLinks_cm).Add(New Strecke(modul.Top_cm, modul.Top_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosRechts_cm).Add(New Galnelio.Dachzeichnung.Strecke(modul.Top_cm, modul.Top_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosLinks_cm).Add(New Galnelio.Dachzeichnung.Strecke(modul.Top_cm, modul.Top_cm + modultraegerLaenge_cm))
                         ElseIf Math.Abs(modul.Bottom_cm - spalte.Y_Unten_mm / 10) <= 1 Then
                             'ist das modul das unterste
                             Dim startMitte_cm As Double = modul.Top_cm - modultraegerLaenge_cm * 0.5
-                            listeNachX_cm(schienePosRechts_cm).Add(New Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
-                            listeNachX_cm(schienePosRechts_cm).Add(New Strecke(modul.Bottom_cm - modultraegerLaenge_cm, modul.Bottom_cm))
-                            listeNachX_cm(schienePosLinks_cm).Add(New Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
-                            listeNachX_cm(schienePosLinks_cm).Add(New Strecke(modul.Bottom_cm - modultraegerLaenge_cm, modul.Bottom_cm))
+                            listeNachX_cm(schienePosRechts_cm).Add(New Galnelio.Dachzeichnung.Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosRechts_cm).Add(New Galnelio.Dachzeichnung.Strecke(modul.Bottom_cm - modultraegerLaenge_cm, modul.Bottom_cm))
+                            listeNachX_cm(schienePosLinks_cm).Add(New Galnelio.Dachzeichnung.Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosLinks_cm).Add(New Galnelio.Dachzeichnung.Strecke(modul.Bottom_cm - modultraegerLaenge_cm, modul.Bottom_cm))
                         Else
                             Dim startMitte_cm As Double = modul.Top_cm - modultraegerLaenge_cm * 0.5
-                            listeNachX_cm(schienePosRechts_cm).Add(New Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
-                            listeNachX_cm(schienePosLinks_cm).Add(New Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosRechts_cm).Add(New Galnelio.Dachzeichnung.Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
+                            listeNachX_cm(schienePosLinks_cm).Add(New Galnelio.Dachzeichnung.Strecke(startMitte_cm, startMitte_cm + modultraegerLaenge_cm))
                         End If
                     Next
                 Next
             Next
 
-            For Each paarSchiene As KeyValuePair(Of Double, List(Of Strecke)) In listeNachX_cm
-                Dim ListeModultragschieneStrecken As List(Of Strecke) = Strecke.bildeStrecken(paarSchiene.Value)
-                For Each abschnitt As Strecke In ListeModultragschieneStrecken
+            For Each paarSchiene As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In listeNachX_cm
+                Dim ListeModultragschieneStrecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(paarSchiene.Value)
+                For Each abschnitt As Galnelio.Dachzeichnung.Strecke In ListeModultragschieneStrecken
                     ' Position and size are already in cm here, unlike the mm-based base rails.
                     Dim schiene As Rail = getModultraegerschiene(New PointF(CSng(paarSchiene.Key), CSng(abschnitt.Start)), New SizeF(CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100), CSng(abschnitt.Laenge)))
                     Schienen.Add(schiene)

@@ -15,8 +15,8 @@ Namespace RALLATIX.Modulfeld
 Partial Public Class KlemmenEinlagig
     Inherits StatischesModulfeld
 
-    Private m_Schienen As List(Of Rail)
-    Private m_BefestigungsPunkte As List(Of RafterPoint)
+    Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
 #Region "Properties"
 
@@ -39,7 +39,7 @@ Partial Public Class KlemmenEinlagig
             Else
                 ' Without any roof members there is nothing to fix the rails to, so every module
                 ' of the field is flagged.
-                For Each pvm As PVModul In PvModule
+                For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                     pvm.HasError = True
                 Next
             End If
@@ -59,7 +59,7 @@ Partial Public Class KlemmenEinlagig
         r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.anzahlBefestigungsmittel
     End Sub
 
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub
 
@@ -67,22 +67,22 @@ Partial Public Class KlemmenEinlagig
     ''' Extends the rails of the modules at the edge in the given direction, then recomputes the
     ''' fixing points from scratch.
     ''' </summary>
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
-        Dim listModulKante As List(Of PVModul)
-        Dim listModulProRichtung As List(Of PVModul)
-        Dim listModulRichtung As List(Of PVModul)
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Dim listModulKante As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listModulProRichtung As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listModulRichtung As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
-        listModulProRichtung = New List(Of PVModul)
-        listModulKante = New List(Of PVModul)
+        listModulProRichtung = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        listModulKante = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, listModulKante, listModulProRichtung)
-        listModulRichtung = New List(Of PVModul)
+        listModulRichtung = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
-        For Each pvm As PVModul In listModulProRichtung
-            Dim pvmImFeld As PVModul
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listModulProRichtung
+            Dim pvmImFeld As Galnelio.Dachzeichnung.Controls.PVModul
 
             ' Swaps the roof-wide module for this field's instance with the same ID, so flags and
             ' rails are changed on the field's own modules.
-            pvmImFeld = CType(Me.getModul(pvm.ID), PVModul)
+            pvmImFeld = CType(Me.getModul(pvm.ID), Galnelio.Dachzeichnung.Controls.PVModul)
             If Me.istModulRelevantZumVerlaengern(pvmImFeld, p_Richtung) Then
                 listModulRichtung.Add(pvmImFeld)
             End If
@@ -90,7 +90,7 @@ Partial Public Class KlemmenEinlagig
 
         UeberkragungKoriegieren(listModulRichtung, p_Richtung)
 
-        For Each pvm As PVModul In listModulRichtung
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listModulRichtung
             ' Only kragArmPruefen runs after this. The extension check from setzeGestellsystem is
             ' not repeated, so these cleared flags are not re-evaluated by it.
             pvm.HasError = False
@@ -143,7 +143,7 @@ Partial Public Class KlemmenEinlagig
     ''' <summary>
     ''' Appends to the existing lists without clearing them.
     ''' </summary>
-    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint))
+    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
         Schienen.AddRange(p_schienen)
         BefestigungsPunkte.AddRange(p_bfm)
     End Sub
@@ -151,26 +151,26 @@ Partial Public Class KlemmenEinlagig
     ''' <summary>
     ''' Created lazily, so setting Nothing yields a new empty list on the next read.
     ''' </summary>
-    Public Property Schienen As List(Of Rail)
+    Public Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             If m_Schienen Is Nothing Then
-                m_Schienen = New List(Of Rail)
+                m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return m_Schienen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Schienen = value
         End Set
     End Property
 
-    Public Property BefestigungsPunkte As List(Of RafterPoint)
+    Public Property BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         Get
             If m_BefestigungsPunkte Is Nothing Then
-                m_BefestigungsPunkte = New List(Of RafterPoint)
+                m_BefestigungsPunkte = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             End If
             Return m_BefestigungsPunkte
         End Get
-        Set(ByVal value As List(Of RafterPoint))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             m_BefestigungsPunkte = value
         End Set
     End Property
@@ -195,7 +195,7 @@ Partial Public Class KlemmenEinlagig
     ''' with fixing on the roof cover and rafter roofs give vertical members, and everything else
     ''' gives horizontal ones.
     ''' </summary>
-    Public ReadOnly Property DachKonstruktionen As List(Of Dachkonstruktion)
+    Public ReadOnly Property DachKonstruktionen As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
         Get
 
             If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
@@ -280,11 +280,11 @@ Partial Public Class KlemmenEinlagig
                 listeStrecken = Strecke.bildeStrecken(streckenListe.Value)
 
                 For Each abschnitt As Strecke In listeStrecken
-                    Dim dkErste As Dachkonstruktion
-                    Dim dkLetzte As Dachkonstruktion
-                    Dim liste_dk As List(Of Dachkonstruktion)
+                    Dim dkErste As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+                    Dim dkLetzte As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+                    Dim liste_dk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                     Dim schienenlaenge As SizeF
-                    Dim schiene As Rail
+                    Dim schiene As Galnelio.Dachzeichnung.Controls.Rail
                     Dim railstartpoint As PointF
 
                     ' Positions are in mm here, while the roof members use cm, hence the factor
@@ -310,7 +310,7 @@ Partial Public Class KlemmenEinlagig
                     ' times 100.
                     railstartpoint = New PointF(CSng(abschnitt.Start / 10), CSng(streckenListe.Key / 10))
                     schienenlaenge = New SizeF(CSng(abschnitt.Laenge / 10), CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100))
-                    schiene = New Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
+                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
                     schiene.Selected = True
 
                     Schienen.Add(schiene)
@@ -353,11 +353,11 @@ Partial Public Class KlemmenEinlagig
                 listeStrecken = Strecke.bildeStrecken(streckenListe.Value)
 
                 For Each abschnitt As Strecke In listeStrecken
-                    Dim dkErste As Dachkonstruktion
-                    Dim dkLetzte As Dachkonstruktion
-                    Dim liste_dk As List(Of Dachkonstruktion)
+                    Dim dkErste As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+                    Dim dkLetzte As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+                    Dim liste_dk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                     Dim schienenlaenge As SizeF
-                    Dim schiene As Rail
+                    Dim schiene As Galnelio.Dachzeichnung.Controls.Rail
                     Dim railstartpoint As PointF
 
                     liste_dk = Me.DachKonstruktionen.FindAll(Function(x) x.Bottom_cm(True) * 10 > abschnitt.Start AndAlso x.top_cm(True) * 10 < abschnitt.Ende)
@@ -379,7 +379,7 @@ Partial Public Class KlemmenEinlagig
 
                     railstartpoint = New PointF(CSng(streckenListe.Key / 10), CSng(abschnitt.Start / 10))
                     schienenlaenge = New SizeF(CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100), CSng(abschnitt.Laenge / 10))
-                    schiene = New Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
+                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
                     schiene.Selected = True
 
                     Schienen.Add(schiene)
@@ -390,10 +390,10 @@ Partial Public Class KlemmenEinlagig
     End Sub
 
     Private Sub setzeBefestigungspunkte()
-        For Each sc As Rail In Schienen
-            Dim liste_dk As List(Of Dachkonstruktion)
+        For Each sc As Galnelio.Dachzeichnung.Controls.Rail In Schienen
+            Dim liste_dk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
-            liste_dk = New List(Of Dachkonstruktion)
+            liste_dk = New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
             If Not Me.DachKonstruktionenAusrichtungVertikal Then
                 liste_dk = RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(x) x.Bottom_cm(True) > sc.Top_cm AndAlso x.top_cm(True) < sc.Bottom_cm AndAlso x.istHorizontal)
@@ -401,9 +401,9 @@ Partial Public Class KlemmenEinlagig
                 liste_dk = RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(x) x.right_cm > sc.Left_cm AndAlso x.left_cm < sc.Right_cm AndAlso x.IstVertikal)
             End If
 
-            For Each fc As Dachkonstruktion In liste_dk
+            For Each fc As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In liste_dk
                 Dim BefestigungsPunkt_pos As PointF
-                Dim bf As RafterPoint
+                Dim bf As Galnelio.Dachzeichnung.Controls.RafterPoint
 
                 BefestigungsPunkt_pos = New PointF()
 
@@ -413,7 +413,7 @@ Partial Public Class KlemmenEinlagig
                     BefestigungsPunkt_pos = New PointF(CSng(sc.positionInCM.X + sc.RailSize.Width * 0.5), CSng(fc.top_cm(True) + DatenZeichnung.BreiteDachkonstruktion_cm * 0.5))
                 End If
 
-                bf = New RafterPoint(BefestigungsPunkt_pos, Me.RoofElemente.GetFactor, RoofElemente, enumRafterPointFenceMountingType.Mittelklemme, 10)
+                bf = New Galnelio.Dachzeichnung.Controls.RafterPoint(BefestigungsPunkt_pos, Me.RoofElemente.GetFactor, RoofElemente, enumRafterPointFenceMountingType.Mittelklemme, 10)
                 BefestigungsPunkte.Add(bf)
             Next
         Next
@@ -422,7 +422,7 @@ Partial Public Class KlemmenEinlagig
 
     Private Sub selectiereBefestigungspunkte()
 
-        For Each bf As RafterPoint In BefestigungsPunkte
+        For Each bf As Galnelio.Dachzeichnung.Controls.RafterPoint In BefestigungsPunkte
             bf.Selected = True
         Next
     End Sub
@@ -451,35 +451,35 @@ Partial Public Class KlemmenEinlagig
     ''' Modules are keyed by their left edge (portrait) or top edge (landscape), with exact float
     ''' keys. Only the first module of each group is checked for a neighbour.
     ''' </summary>
-    Private Sub UeberkragungKoriegieren(ByVal p_ListeModule As List(Of PVModul), ByVal p_Richtung As Galnelio.Typ.Richtung)
-        Dim dictionary_module As New SortedList(Of Double, List(Of PVModul))
+    Private Sub UeberkragungKoriegieren(ByVal p_ListeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Dim dictionary_module As New SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
 
-        For Each pvm As PVModul In p_ListeModule
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             If Me.ModulausrichtungHochkant Then
                 If Not dictionary_module.ContainsKey(pvm.Left_cm) Then
-                    dictionary_module.Add(pvm.Left_cm, New List(Of PVModul))
+                    dictionary_module.Add(pvm.Left_cm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                 End If
                 dictionary_module(pvm.Left_cm).Add(pvm)
             Else
                 If Not dictionary_module.ContainsKey(pvm.Top_cm) Then
-                    dictionary_module.Add(pvm.Top_cm, New List(Of PVModul))
+                    dictionary_module.Add(pvm.Top_cm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                 End If
                 dictionary_module(pvm.Top_cm).Add(pvm)
             End If
         Next
 
-        For Each liste_modul As List(Of PVModul) In dictionary_module.Values
+        For Each liste_modul As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In dictionary_module.Values
             ' With vertical members only LINKS and RECHTS have any effect. With horizontal members
             ' only OBEN and UNTEN do.
             If Me.DachKonstruktionenAusrichtungVertikal Then
                 If Not liste_modul.Item(0).hatLinkenNachbar AndAlso p_Richtung = Galnelio.Typ.Richtung.LINKS Then
-                    Dim dk As Dachkonstruktion
+                    Dim dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
 
                     ' DachKonstruktionen(0) requires a non-empty member list.
                     dk = getDachkonstruktionLautPos(liste_modul.Item(0).Left_cm, True, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If Not dk Is Nothing Then
-                        For Each pvm As PVModul In liste_modul
-                            For Each schiene As Rail In getModultraegerUnterModul(pvm)
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In liste_modul
+                            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(pvm)
                                 ' Rails already within 3 cm of the member edge are left as they
                                 ' are.
                                 If Math.Abs(schiene.Left_cm - dk.left_cm) > 3 Then
@@ -499,12 +499,12 @@ Partial Public Class KlemmenEinlagig
                 End If
 
                 If Not liste_modul.Item(0).hatRechtenNachbar AndAlso p_Richtung = Galnelio.Typ.Richtung.RECHTS Then
-                    Dim dk As Dachkonstruktion
+                    Dim dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
 
                     dk = getDachkonstruktionLautPos(liste_modul.Item(0).Right_cm - Me.Gestellsystem.SchienenbreiteEindimensional_m * 100, False, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If Not dk Is Nothing Then
-                        For Each pvm As PVModul In liste_modul
-                            For Each schiene As Rail In getModultraegerUnterModul(pvm)
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In liste_modul
+                            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(pvm)
                                 If Math.Abs(schiene.Right_cm - dk.right_cm) > 3 Then
                                     Dim flowstrecke As Single
 
@@ -522,12 +522,12 @@ Partial Public Class KlemmenEinlagig
             ElseIf Not Me.DachKonstruktionenAusrichtungVertikal Then
 
                 If Not liste_modul.Item(0).hatOberenNachbar AndAlso p_Richtung = Galnelio.Typ.Richtung.OBEN Then
-                    Dim dk As Dachkonstruktion
+                    Dim dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
 
                     dk = getDachkonstruktionLautPos(liste_modul.Item(0).Top_cm, True, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If Not dk Is Nothing Then
-                        For Each pvm As PVModul In liste_modul
-                            For Each schiene As Rail In getModultraegerUnterModul(pvm)
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In liste_modul
+                            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(pvm)
                                 If Math.Abs(schiene.Top_cm - dk.top_cm(True)) > 3 Then
                                     Dim flowstrecke As Single
 
@@ -541,12 +541,12 @@ Partial Public Class KlemmenEinlagig
                 End If
 
                 If Not liste_modul.Item(0).hatUnterenNachbar AndAlso p_Richtung = Galnelio.Typ.Richtung.UNTEN Then
-                    Dim dk As Dachkonstruktion
+                    Dim dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
 
                     dk = getDachkonstruktionLautPos(liste_modul.Item(0).Bottom_cm - Me.Gestellsystem.SchienenbreiteEindimensional_m * 100, False, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If Not dk Is Nothing Then
-                        For Each pvm As PVModul In liste_modul
-                            For Each schiene As Rail In getModultraegerUnterModul(pvm)
+                        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In liste_modul
+                            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(pvm)
                                 If Math.Abs(schiene.Bottom_cm - dk.Bottom_cm(True)) > 3 Then
                                     Dim flowstrecke As Single
 
@@ -567,10 +567,10 @@ Partial Public Class KlemmenEinlagig
     ''' not drop a rail. The rail must lie strictly inside the module across its direction, and the
     ''' module must lie fully within the rail's length.
     ''' </summary>
-    Private Function getModultraegerUnterModul(ByVal p_pvm As PVModul) As List(Of Rail)
-        Dim ergebnis As New List(Of Rail)
+    Private Function getModultraegerUnterModul(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Dim ergebnis As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
-        For Each sc As Rail In Schienen
+        For Each sc As Galnelio.Dachzeichnung.Controls.Rail In Schienen
             If sc.istHorizontal Then
                 If Math.Round(p_pvm.Top_cm, 3) < Math.Round(sc.Top_cm, 3) AndAlso _
                     Math.Round(p_pvm.Bottom_cm, 3) > Math.Round(sc.Bottom_cm, 3) AndAlso _
@@ -687,13 +687,13 @@ Partial Public Class KlemmenEinlagig
     ''' field. Each orientation uses its own spacings. This returns an empty list, not Nothing, when
     ''' neither group yields a field.
     ''' </summary>
-    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
-        Dim listQuer As New List(Of PVModul)
-        Dim listHochkant As New List(Of PVModul)
+    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+        Dim listQuer As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listHochkant As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim ergebnis As List(Of IModulFeld)
         Dim pvmF_hochkant, pvmF_Quer As ICollection(Of IModulFeld)
 
-        For Each pvm As PVModul In p_ListeModule
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             If pvm.Hochkant Then
                 listHochkant.Add(pvm)
             Else
@@ -717,7 +717,7 @@ Partial Public Class KlemmenEinlagig
     ''' that gaps a little over the nominal spacing still count as touching: a 20 mm spacing becomes
     ''' 20.2 mm. The ByVal parameters are changed only locally.
     ''' </summary>
-    Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
         Dim MODULVERGROESSERUNG_PROZENT As Double = 0.01
         p_AbstandHorizontal_mm *= 1 + MODULVERGROESSERUNG_PROZENT
         p_AbstandVertikal_mm *= 1 + MODULVERGROESSERUNG_PROZENT
@@ -727,10 +727,10 @@ Partial Public Class KlemmenEinlagig
             ' Every module gets fresh neighbour lists before any linking. Otherwise links from an
             ' earlier grouping would carry over into hatLinkenNachbar and the other neighbour
             ' checks.
-            pvm.LinkeNachbarn = New List(Of PVModul)
-            pvm.RechteNachbarn = New List(Of PVModul)
-            pvm.ObereNachbarn = New List(Of PVModul)
-            pvm.UntereNachbarn = New List(Of PVModul)
+            pvm.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            pvm.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            pvm.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            pvm.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Next
         For Each pvm In p_ListeModule
             Dim links, rechts, oben, unten As Double
@@ -813,8 +813,8 @@ endY:
 
         Next
         'Zusammenhängende Module zu Feldern zusammenfassen
-        Dim im As List(Of PVModul)
-        im = New List(Of PVModul)
+        Dim im As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        im = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         im.AddRange(p_ListeModule)
         Dim ergebnis As List(Of IModulFeld)
         ergebnis = Nothing
@@ -823,8 +823,8 @@ endY:
         ' modules from the work list. Each field becomes its own KlemmenEinlagig. If the input is
         ' empty the result stays Nothing, which the caller checks for.
         While im.Count > 0
-            Dim l As List(Of PVModul)
-            l = New List(Of PVModul)
+            Dim l As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            l = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             l = StatischesModulfeld.erzeugeZusammenhaengendesFeld(im.Item(0), l)
             If ergebnis Is Nothing Then ergebnis = New List(Of IModulFeld)
             ergebnis.Add(New KlemmenEinlagig(l, r_dach.RoofElemente1, r_dach.DatenZeichnung))

@@ -37,7 +37,7 @@ Namespace RALLATIX.Modulfeld
                     SchienenVerlängern()
                 Else
                     'keine Dachkonstruktion -> keine Elemente erzeugen
-                    For Each M As PVModul In PvModule
+                    For Each M As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                         'Module als fehlerhaft markieren
                         M.Fehlerhaft = True
                     Next
@@ -66,19 +66,19 @@ Namespace RALLATIX.Modulfeld
         ''' A module is extended at most once per direction. Its ID is looked up in the list for
         ''' that direction, and if it is found nothing happens.
         ''' </summary>
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
 
             Dim ende As Boolean = False
             Dim _ModulFeld As ModulField
-            Dim modulReiheModul As List(Of PVModul)
-            Dim modulReiheKlemme As List(Of PVModul)
-            Dim listeVerlaengern As List(Of PVModul)
-            Dim r_modul As PVModul
+            Dim modulReiheModul As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim modulReiheKlemme As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim listeVerlaengern As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim r_modul As Galnelio.Dachzeichnung.Controls.PVModul
 
             'prüfen, ob das Modul in dieser Richtung schon verlängert wurde
             Select Case p_Richtung
                 Case Galnelio.Typ.Richtung.LINKS
-                    For Each modul_ As PVModul In nachLinksVerlaengertePvms
+                    For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In nachLinksVerlaengertePvms
                         If modul_.ID = p_Modul.ID Then
                             ende = True
                             Exit For
@@ -86,7 +86,7 @@ Namespace RALLATIX.Modulfeld
                     Next
 
                 Case Galnelio.Typ.Richtung.RECHTS
-                    For Each modul_ As PVModul In nachRechtsVerlaengertePvms
+                    For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In nachRechtsVerlaengertePvms
                         If modul_.ID = p_Modul.ID Then
                             ende = True
                             Exit For
@@ -94,7 +94,7 @@ Namespace RALLATIX.Modulfeld
                     Next
 
                 Case Galnelio.Typ.Richtung.UNTEN
-                    For Each modul_ As PVModul In nachUntenVerlaengertePvms
+                    For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In nachUntenVerlaengertePvms
                         If modul_.ID = p_Modul.ID Then
                             ende = True
                             Exit For
@@ -102,7 +102,7 @@ Namespace RALLATIX.Modulfeld
                     Next
 
                 Case Galnelio.Typ.Richtung.OBEN
-                    For Each modul_ As PVModul In nachObenVerlaengertePvms
+                    For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In nachObenVerlaengertePvms
                         If modul_.ID = p_Modul.ID Then
                             ende = True
                             Exit For
@@ -116,16 +116,16 @@ Namespace RALLATIX.Modulfeld
             End If
 
             'zugehörige Reihe laden
-            modulReiheKlemme = New List(Of PVModul)
-            modulReiheModul = New List(Of PVModul)
+            modulReiheKlemme = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modulReiheModul = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             DirectCast(Hauptfeld, RoofElemente).setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, modulReiheModul, modulReiheKlemme)
 
             'Module der Reihe sammeln, die verlängert werden müssen
-            listeVerlaengern = New List(Of PVModul)
-            For Each modul_ As PVModul In modulReiheKlemme
+            listeVerlaengern = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In modulReiheKlemme
                 ' Each row module is looked up again by ID in this field, so the checks and flag
                 ' changes act on this field's own module instances.
-                r_modul = DirectCast(getModulNachId(modul_.ID), PVModul)
+                r_modul = DirectCast(getModulNachId(modul_.ID), Galnelio.Dachzeichnung.Controls.PVModul)
                 If mussVerlaengertWerden(r_modul, p_Richtung) Then
                     listeVerlaengern.Add(r_modul)
                 End If
@@ -147,7 +147,7 @@ Namespace RALLATIX.Modulfeld
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, Hochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
 
             'verlängerte Module sind nicht mehr fehlerhaft
-            For Each X_ As PVModul In listeVerlaengern
+            For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
                 X_.Fehlerhaft = False
             Next
 

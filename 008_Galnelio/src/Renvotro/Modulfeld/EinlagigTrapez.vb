@@ -17,9 +17,9 @@ Namespace Renvotro.Modulfeld
         Private m_AnzahlEndklemmen As Integer = 0
         Private m_AnzahlMittelklemmen As Integer = 0
 
-        Private m_Schienen As List(Of Dachzeichnung.Controls.Rail)
+        Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
-        Private m_Befestiger As List(Of Dachzeichnung.Controls.RafterPoint)
+        Private m_Befestiger As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
 #End Region 'Proberties
 
@@ -42,7 +42,7 @@ Namespace Renvotro.Modulfeld
         End Function
 
 
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
         End Sub
 
         Private ReadOnly Property Gestellsystem() As Renvotro.Gestellsystem.EinlagigTrapez
@@ -80,7 +80,7 @@ Namespace Renvotro.Modulfeld
         ''' Chronos in portrait takes one fastener per selected point; the other cases take two per
         ''' point.
         ''' </summary>
-        Public Overrides Sub setzeGestellsystemInRoofelemente(ByRef r_roofElemente As Dachzeichnung.RoofElemente, ByRef r_bedarfsListe As Dachzeichnung.BedarfsListe.BedarfsListe)
+        Public Overrides Sub setzeGestellsystemInRoofelemente(ByRef r_roofElemente As Galnelio.Dachzeichnung.RoofElemente, ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
             r_roofElemente.ListeSchienen.AddRange(Schienen)
             r_roofElemente.RafterPoints.AddRange(Befestiger)
             r_bedarfsListe.AnzahlEndklemmen_St += m_AnzahlEndklemmen 'von Modulen und Rand
@@ -110,7 +110,7 @@ Namespace Renvotro.Modulfeld
         ''' <summary>
         ''' Appends to the current lists and does not clear them first.
         ''' </summary>
-        Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Dachzeichnung.Controls.RafterPoint))
+        Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             Schienen.AddRange(p_schienen)
             Befestiger.AddRange(p_bfm)
         End Sub
@@ -127,26 +127,26 @@ Namespace Renvotro.Modulfeld
         ''' The getter creates an empty list on demand, so reading never returns Nothing. Setting
         ''' Nothing only lasts until the next read.
         ''' </summary>
-        Public Property Schienen As List(Of Dachzeichnung.Controls.Rail)
+        Public Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
                 If (m_Schienen Is Nothing) Then
-                    m_Schienen = New List(Of Dachzeichnung.Controls.Rail)()
+                    m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)()
                 End If
                 Return m_Schienen
             End Get
-            Set(ByVal value As List(Of Dachzeichnung.Controls.Rail))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_Schienen = value
             End Set
         End Property
 
-        Public Property Befestiger As List(Of Dachzeichnung.Controls.RafterPoint)
+        Public Property Befestiger As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Get
                 If (m_Befestiger Is Nothing) Then
-                    m_Befestiger = New List(Of Dachzeichnung.Controls.RafterPoint)()
+                    m_Befestiger = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)()
                 End If
                 Return m_Befestiger
             End Get
-            Set(ByVal value As List(Of Dachzeichnung.Controls.RafterPoint))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
                 m_Befestiger = value
             End Set
         End Property
@@ -156,7 +156,7 @@ Namespace Renvotro.Modulfeld
         ''' rafter roof is used when the drawing says so. Otherwise the horizontal structures are
         ''' used.
         ''' </summary>
-        Private ReadOnly Property DachKonstruktionen() As List(Of Dachzeichnung.Controls.Dachkonstruktion)
+        Private ReadOnly Property DachKonstruktionen() As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
             Get
                 ' Blechdach-Fall
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
@@ -175,18 +175,18 @@ Namespace Renvotro.Modulfeld
         ''' <summary>
         ''' Private: fields are created only through erzeugeZusammenGefassteModulFelder.
         ''' </summary>
-        Private Sub New(ByVal p_Module As List(Of Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
 
 
-        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
             ' Both gaps are widened by 1% as a tolerance, so modules placed at or just above the
             ' nominal gap still count as neighbours. Example: 20 mm becomes 20.2 mm.
             Dim x_AbstandOffset As Double = 0.01 ' = 1%
             p_AbstandHorizontal_mm *= (1 + x_AbstandOffset)
             p_AbstandVertikal_mm *= (1 + x_AbstandOffset)
-            Dim x_ListeModule As List(Of Dachzeichnung.Controls.PVModul)
+            Dim x_ListeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' This stays Nothing when no modules are passed in, and the caller checks for that.
             Dim listeAllerFelder As List(Of IModulFeld) = Nothing
 
@@ -194,19 +194,19 @@ Namespace Renvotro.Modulfeld
             ' the other module's lists, so resetting inside the loop would wipe links added for
             ' earlier modules.
             For Each PVModul In p_ListeModule
-                PVModul.LinkeNachbarn = New List(Of Dachzeichnung.Controls.PVModul)
-                PVModul.RechteNachbarn = New List(Of Dachzeichnung.Controls.PVModul)
-                PVModul.ObereNachbarn = New List(Of Dachzeichnung.Controls.PVModul)
-                PVModul.UntereNachbarn = New List(Of Dachzeichnung.Controls.PVModul)
+                PVModul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                PVModul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                PVModul.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                PVModul.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Next
 
-            For Each PVModul As Dachzeichnung.Controls.PVModul In p_ListeModule
+            For Each PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
 
                 Dim aktLeft_mm As Double = PVModul.PositionInMM.X
                 Dim aktRight_mm As Double = PVModul.PositionInMM.X + PVModul.sizeInMM.Width
                 Dim aktTop_mm As Double = PVModul.PositionInMM.Y
                 Dim aktBottom_mm As Double = PVModul.PositionInMM.Y + PVModul.sizeInMM.Height
-                For Each PVModulAndere As Dachzeichnung.Controls.PVModul In p_ListeModule
+                For Each PVModulAndere As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                     If PVModul Is PVModulAndere Then
                         Continue For
                     End If
@@ -290,14 +290,14 @@ abbruchOberen:
             Next
 
             ' Alle Module nach Feldern zusammenstellen
-            Dim x_ListeAllerModule As New List(Of Dachzeichnung.Controls.PVModul)
+            Dim x_ListeAllerModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             x_ListeAllerModule.AddRange(p_ListeModule)
 
             ' Each pass takes the first remaining module, collects its connected field through the
             ' neighbour links, wraps it in its own EinlagigTrapez and removes those modules from
             ' the list.
             While x_ListeAllerModule.Count > 0
-                x_ListeModule = New List(Of Dachzeichnung.Controls.PVModul)
+                x_ListeModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 x_ListeModule = PVscout.Gestellsystem.StatischesModulfeld.erzeugeZusammenhaengendesFeld(x_ListeAllerModule(0), x_ListeModule)
 
                 If (listeAllerFelder Is Nothing) Then
@@ -307,7 +307,7 @@ abbruchOberen:
                 listeAllerFelder.Add(New EinlagigTrapez(x_ListeModule, r_dach.RoofElemente1, r_dach.DatenZeichnung))
 
                 ' Module entfernen                
-                For Each PVModul As Dachzeichnung.Controls.PVModul In x_ListeModule
+                For Each PVModul As Galnelio.Dachzeichnung.Controls.PVModul In x_ListeModule
                     x_ListeAllerModule.Remove(PVModul)
                 Next
             End While
@@ -318,9 +318,9 @@ abbruchOberen:
         ''' Portrait and landscape modules are grouped separately, with their own gaps. A portrait
         ''' and a landscape module therefore never share a field, even when they touch.
         ''' </summary>
-        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
-            Dim listeQuer As New List(Of Dachzeichnung.Controls.PVModul)
-            Dim listeHoch As New List(Of Dachzeichnung.Controls.PVModul)
+        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+            Dim listeQuer As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim listeHoch As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
             For Each PVModul In p_ListeModule
                 If PVModul.Hochkant Then
@@ -375,21 +375,21 @@ abbruchOberen:
         ' Liefert alle langen Befestiger
         ' Dies Verteilung auf verschiedene Reihen bzw. Schienen( in Trapez: Iscolar) bzw. Verteilung auf die Schiene ist 
         ' aber in dieser Funktion alleine nicht festgehalten. Kann durch weitere Funktion gemacht werden.
-        Private Function getBefestigerLang(ByVal p_selectAll As Boolean) As List(Of Dachzeichnung.Controls.RafterPoint)
+        Private Function getBefestigerLang(ByVal p_selectAll As Boolean) As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Dim anzZuSetzendeBefestiger_st As Int32
-            Dim ListeBefestiger As New List(Of Dachzeichnung.Controls.RafterPoint)
+            Dim ListeBefestiger As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
             For Each _Schiene In Schienen
-                Dim listeDk As List(Of Dachzeichnung.Controls.Dachkonstruktion) = _
-                        (From dk As Dachzeichnung.Controls.Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach _
+                Dim listeDk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = _
+                        (From dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach _
                          Where Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.left_cm)) OrElse _
                                Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.right_cm)) _
                         Order By dk.left_cm Select dk).ToList()
 
-                Dim listeBleidk As List(Of Dachzeichnung.Controls.Dachkonstruktion) = (From dk In listeDk Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH Select dk).ToList()
+                Dim listeBleidk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = (From dk In listeDk Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH Select dk).ToList()
                 For Each dk In listeBleidk
-                    Dim x_RafterPoint As Dachzeichnung.Controls.RafterPoint =
-                        New Dachzeichnung.Controls.RafterPoint(New PointF(CSng(dk.left_cm),
+                    Dim x_RafterPoint As Galnelio.Dachzeichnung.Controls.RafterPoint =
+                        New Galnelio.Dachzeichnung.Controls.RafterPoint(New PointF(CSng(dk.left_cm),
                                                                CSng(_Schiene.Top_cm + (_Schiene.Height * (1 / 2)))),
                                                                RoofElemente.GetFactor(),
                                                                RoofElemente,
@@ -408,8 +408,8 @@ abbruchOberen:
                     bfp.Selected = True
                 Next
             Else
-                Dim listeDk As List(Of Dachzeichnung.Controls.Dachkonstruktion) = _
-                            (From dk As Dachzeichnung.Controls.Dachkonstruktion In DachKonstruktionen Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH Select dk).ToList()
+                Dim listeDk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = _
+                            (From dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DachKonstruktionen Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH Select dk).ToList()
                 ' Step for the zigzag selection. Example: 120 found and 46 needed gives
                 ' ceiling(2.6) = 3. The step is capped at 5 and set to 1 when nothing is needed,
                 ' which avoids dividing by zero.
@@ -418,7 +418,7 @@ abbruchOberen:
                 GestellsystemFunktionen.selectiereBfpZickZack(ListeBefestiger, Schienen, listeDk, schritte)
                 ' The groups are keyed by Left_cm, so each group holds all points sharing one x
                 ' position, ordered left to right.
-                Dim ListeRailPoints_GruppiertNachSchiene As Dictionary(Of Single, List(Of Dachzeichnung.Controls.RafterPoint)) =
+                Dim ListeRailPoints_GruppiertNachSchiene As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)) =
                     (From bfp In ListeBefestiger Order By bfp.Left_cm Group By Left_cm = bfp.Left_cm Into Group Order By Left_cm).ToDictionary(Function(key) key.Left_cm, Function(value) value.Group.ToList())
 
                 ' von oben nach unten und von unten nach oben
@@ -431,7 +431,7 @@ abbruchOberen:
                 Dim bereitsGesetzt As Int32 = (From rp In ListeBefestiger Where rp.Selected).Count
                 While bereitsGesetzt < anzZuSetzendeBefestiger_st
                     If (SchienenIndex_oben >= SchienenIndex_unten) Then Exit While
-                    For Each rp As Dachzeichnung.Controls.RafterPoint In ListeRailPoints_GruppiertNachSchiene.Values(SchienenIndex_oben)
+                    For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In ListeRailPoints_GruppiertNachSchiene.Values(SchienenIndex_oben)
                         rp.Selected = True
                     Next
                     bereitsGesetzt = (From rp In ListeBefestiger Where rp.Selected).Count
@@ -440,7 +440,7 @@ abbruchOberen:
                     ' required number.
                     If (bereitsGesetzt > anzZuSetzendeBefestiger_st) OrElse (SchienenIndex_oben >= SchienenIndex_unten) Then Exit While
 
-                    For Each rp As Dachzeichnung.Controls.RafterPoint In ListeRailPoints_GruppiertNachSchiene.Values(SchienenIndex_unten)
+                    For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In ListeRailPoints_GruppiertNachSchiene.Values(SchienenIndex_unten)
                         rp.Selected = True
                     Next
                     SchienenIndex_unten -= 1
@@ -461,11 +461,11 @@ abbruchOberen:
         ''' Each row adds 4 end clamps and 2 middle clamps per joint, so 6 modules give 10 middle
         ''' clamps.
         ''' </summary>
-        Private Function getSchienenLang() As List(Of Dachzeichnung.Controls.Rail)
+        Private Function getSchienenLang() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Dim x_Laenge_mm As Single
             Dim spaltenabstand_cm As Single = 2
             Dim x_Top_mm As Single
-            Dim listeSchienen As New List(Of Dachzeichnung.Controls.Rail)
+            Dim listeSchienen As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Dim faktor As Single = RoofElemente.GetFactor()
 
             For Each modulReihe In ModulReihenVonOben.Keys
@@ -480,9 +480,9 @@ abbruchOberen:
                     Dim x_Bottom_mm As Single = CSng(mr.Y_Unten_mm / 10 - ((mr.ModuleDerReihe(0).Laenge_mm / 10) * 0.25F))
                     Dim x_Left_mm As Single = CSng(mr.X_Links_mm) / 10 - spaltenabstand_cm
 
-                    Dim x_RailObere As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_mm, x_Top_mm), faktor, RoofElemente, x_railsize, -1, True)
+                    Dim x_RailObere As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_mm, x_Top_mm), faktor, RoofElemente, x_railsize, -1, True)
                     x_RailObere.Selected = True
-                    Dim x_RailUntere As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_mm, x_Bottom_mm), faktor, RoofElemente, x_railsize, -1, True)
+                    Dim x_RailUntere As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_mm, x_Bottom_mm), faktor, RoofElemente, x_railsize, -1, True)
                     x_RailUntere.Selected = True
                     listeSchienen.Add(x_RailObere)
                     listeSchienen.Add(x_RailUntere)
@@ -498,19 +498,19 @@ abbruchOberen:
         ''' Two points per rail piece, one at each end. The 5 cm offset is the middle of the 10 cm
         ''' high piece. All points are selected, so the count is always twice the number of pieces.
         ''' </summary>
-        Private Function getBefestigerKurz(ByVal schienenstuecke As IList(Of Dachzeichnung.Controls.Rail)) As List(Of Dachzeichnung.Controls.RafterPoint)
-            Dim ListeBefestiger As New List(Of Dachzeichnung.Controls.RafterPoint)
+        Private Function getBefestigerKurz(ByVal schienenstuecke As IList(Of Galnelio.Dachzeichnung.Controls.Rail)) As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
+            Dim ListeBefestiger As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
-            For Each schiene As Dachzeichnung.Controls.Rail In schienenstuecke
-                Dim x_RafterPoint As Dachzeichnung.Controls.RafterPoint =
-                    New Dachzeichnung.Controls.RafterPoint(
+            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In schienenstuecke
+                Dim x_RafterPoint As Galnelio.Dachzeichnung.Controls.RafterPoint =
+                    New Galnelio.Dachzeichnung.Controls.RafterPoint(
                         New PointF(schiene.Left_cm,
                                    schiene.Top_cm + 5),
                         RoofElemente.GetFactor(), RoofElemente, -1, 10)
 
                 x_RafterPoint.Selected = True
-                Dim x_RafterPoint2 As Dachzeichnung.Controls.RafterPoint =
-                    New Dachzeichnung.Controls.RafterPoint(
+                Dim x_RafterPoint2 As Galnelio.Dachzeichnung.Controls.RafterPoint =
+                    New Galnelio.Dachzeichnung.Controls.RafterPoint(
                         New PointF(schiene.Right_cm,
                                    schiene.Top_cm + 5),
                         RoofElemente.GetFactor(), RoofElemente, -1, 10)
@@ -527,7 +527,7 @@ abbruchOberen:
         ''' share the piece at their joint. A module without a right neighbour gets one more pair on
         ''' its right edge. Pieces are 36 cm wide, or 39 cm for Chronos.
         ''' </summary>
-        Private Function getSchienenKurz() As List(Of Dachzeichnung.Controls.Rail)
+        Private Function getSchienenKurz() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Dim x As Single
             Dim x_Top_cm As Single
             Dim x_Bottom_cm As Single
@@ -543,7 +543,7 @@ abbruchOberen:
             Dim AbstandFaktor As Single = 0.25F
             Dim x_railsize As New SizeF(schienenLaenge_cm, 10)
             Dim faktor As Single = RoofElemente.GetFactor()
-            Dim listeSchienen As New List(Of Dachzeichnung.Controls.Rail)
+            Dim listeSchienen As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             For Each modulReihe In ModulReihenVonOben.Keys
                 For Each mr In ModulReihenVonOben(modulReihe)
                     For Each pv_Modul In mr.ModuleDerReihe
@@ -559,10 +559,10 @@ abbruchOberen:
                         x_Right_cm = Math.Min(x, xMax)
 
                         ' Obere Schiene erzeugen
-                        Dim x_RailObere As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
+                        Dim x_RailObere As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
                         x_RailObere.Selected = True
 
-                        Dim x_RailUntere As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
+                        Dim x_RailUntere As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
                         x_RailUntere.Selected = True
                         listeSchienen.Add(x_RailObere)
                         listeSchienen.Add(x_RailUntere)
@@ -570,10 +570,10 @@ abbruchOberen:
                         ' ermitteln ob es an der reichen seite einen nachbarn gibt
                         ' wenn kein nachbar da ist wird eine Weiter schiene benötigt
                         If Not pv_Modul.hatRechtenNachbar Then
-                            Dim x_RailObere1 As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
+                            Dim x_RailObere1 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
                             x_RailObere1.Selected = True
 
-                            Dim x_RailUnter1 As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
+                            Dim x_RailUnter1 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
                             x_RailUnter1.Selected = True
                             listeSchienen.Add(x_RailObere1)
                             listeSchienen.Add(x_RailUnter1)
@@ -603,7 +603,7 @@ abbruchOberen:
         ''' top edge of each module. A module without a lower neighbour also gets a pair on its
         ''' bottom edge.
         ''' </summary>
-        Private Function getSchienenKurzQuer() As List(Of Dachzeichnung.Controls.Rail)
+        Private Function getSchienenKurzQuer() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Dim x_Top_cm As Single
             Dim x_Bottom_cm As Single
 
@@ -613,7 +613,7 @@ abbruchOberen:
             Dim AbstandFaktor As Single = 0.25F
             Dim x_railsize As New SizeF(10, schienenLaenge_cm)
             Dim faktor As Single = RoofElemente.GetFactor()
-            Dim listeSchienen As New List(Of Dachzeichnung.Controls.Rail)
+            Dim listeSchienen As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             For Each ModulSpalte In ModulSpaltenVonLinks.Keys
                 For Each ms In ModulSpaltenVonLinks(ModulSpalte)
                     For Each pv_Modul In ms.PVModule
@@ -636,18 +636,18 @@ abbruchOberen:
                             From dk In RoofElemente.GesamteDachkonstruktionAufDach Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH
                             Order By Math.Abs(x_PosRechts_cm - dk.leftInCM) Select dk.leftInCM)
                         ' Obere Schiene erzeugen        
-                        Dim x_RailObere As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
+                        Dim x_RailObere As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
                         x_RailObere.Selected = True
-                        Dim x_RailObere1 As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
+                        Dim x_RailObere1 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Top_cm), faktor, RoofElemente, x_railsize, -1, True)
                         x_RailObere1.Selected = True
                         listeSchienen.Add(x_RailObere)
                         listeSchienen.Add(x_RailObere1)
                         ' ermitteln ob es an der unteren seite einen nachbarn gibt
                         ' wenn kein nachbar da ist wird eine Weiter schiene benötigt
                         If Not pv_Modul.hatUnterenNachbar Then
-                            Dim x_RailUnter As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
+                            Dim x_RailUnter As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Left_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
                             x_RailUnter.Selected = True
-                            Dim x_RailUnter1 As Dachzeichnung.Controls.Rail = New Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
+                            Dim x_RailUnter1 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(x_Right_cm, x_Bottom_cm), faktor, RoofElemente, x_railsize, -1, True)
                             x_RailUnter1.Selected = True
                             listeSchienen.Add(x_RailUnter)
                             listeSchienen.Add(x_RailUnter1)
@@ -675,15 +675,15 @@ abbruchOberen:
         ''' One selected point per piece, at 5 cm from the left edge (the middle of the 10 cm width)
         ''' and at half the piece height.
         ''' </summary>
-        Private Function getBefestigerKurzQuer(ByVal schienenstuecke As IList(Of Dachzeichnung.Controls.Rail)) As List(Of Dachzeichnung.Controls.RafterPoint)
+        Private Function getBefestigerKurzQuer(ByVal schienenstuecke As IList(Of Galnelio.Dachzeichnung.Controls.Rail)) As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Dim anzZuSetzendeBefestiger_st As Int32
-            Dim ListeBefestiger As New List(Of Dachzeichnung.Controls.RafterPoint)
+            Dim ListeBefestiger As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
             anzZuSetzendeBefestiger_st = CInt(Math.Ceiling(GeneratorFlaeche_m2 * CDbl(Gestellsystem.HakenProQm)))
 
-            For Each schiene As Dachzeichnung.Controls.Rail In schienenstuecke
-                Dim x_RafterPoint As Dachzeichnung.Controls.RafterPoint =
-                    New Dachzeichnung.Controls.RafterPoint(
+            For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In schienenstuecke
+                Dim x_RafterPoint As Galnelio.Dachzeichnung.Controls.RafterPoint =
+                    New Galnelio.Dachzeichnung.Controls.RafterPoint(
                         New PointF(schiene.Left_cm + 5,
                                    schiene.Top_cm + (schiene.RailSize.Height / 2)),
                         RoofElemente.GetFactor(), RoofElemente, -1, 10)

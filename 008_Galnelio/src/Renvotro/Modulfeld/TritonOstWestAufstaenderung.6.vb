@@ -23,7 +23,7 @@ Namespace Renvotro.Modulfeld
         ''' neighbours into one list, depth first. The passed list is filled in place and also
         ''' returned, so an empty list may be passed to start a new field.
         ''' </summary>
-        Protected Shared Function erzeugeZusammenhaengendesFeld(pvGeneratoreinheit As Gestellsystem.GeneratorEinheitControl, p_ZusamemnHaengendeeinheiten As List(Of Dachzeichnung.Controls.IGeneratorEinheit)) As List(Of Dachzeichnung.Controls.IGeneratorEinheit)
+        Protected Shared Function erzeugeZusammenhaengendesFeld(pvGeneratoreinheit As Gestellsystem.GeneratorEinheitControl, p_ZusamemnHaengendeeinheiten As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             If p_ZusamemnHaengendeeinheiten.Contains(pvGeneratoreinheit) = False Then
                 p_ZusamemnHaengendeeinheiten.Add(pvGeneratoreinheit)
             End If

@@ -263,7 +263,7 @@ Namespace Renvotro.Modulfeld
             Next
         End Sub
 
-        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As System.Collections.Generic.ICollection(Of PVscout.IModulFeld)
+        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As System.Collections.Generic.ICollection(Of IModulFeld)
             'Modulreihen nur wenn Module im Quer Modus sind.
             Dim liste As New List(Of PVModul)
             Dim ListeGeneratorEinheiten As List(Of GeneratorEinheitControl)
@@ -278,7 +278,7 @@ Namespace Renvotro.Modulfeld
             Next
             ' The fields are built from the generator units using the landscape (Quer) horizontal
             ' and vertical spacings.
-            Dim ListeModulfelder As New List(Of PVscout.IModulFeld)(erzeugeZusammenGefassteModulFelder(ListeGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+            Dim ListeModulfelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(ListeGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
             Return ListeModulfelder
         End Function
 #End Region

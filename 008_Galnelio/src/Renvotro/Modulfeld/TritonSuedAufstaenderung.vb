@@ -30,7 +30,7 @@ Namespace Renvotro.Modulfeld
         Private m_PN_EN_1991_1_4_PL As Renvotro.Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL = Nothing
         Private m_DS_EN_1991_1_4_DK As Renvotro.Gestellsystem.WindlastBerechnungen.DS_EN_1991_1_4_DK = Nothing
         Private m_BS_EN_1991_1_4_GB As Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB = Nothing
-        Private MatrixDerModule As Dictionary(Of KeyMatrix, List(Of PVModul))
+        Private MatrixDerModule As Dictionary(Of KeyMatrix, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
 
         Private SchluesselSpalteL As List(Of Integer)
 
@@ -80,8 +80,8 @@ Namespace Renvotro.Modulfeld
             ZeichneEndklemmen(r_bedarfsListe, Me.anzahlEndklemmen)
             ZeichneMittelklemmen(r_bedarfsListe, Me.anzahlMittelklemmen)
             ZeichneStuetzen(r_bedarfsListe, Me.AnzahlStuetzen)
-            For Each modul As PVModul In Me.PvModule
-                For Each pvm As PVModul In r_roofElemente.ListePVModule
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In r_roofElemente.ListePVModule
                     ' Modules are matched by ID. Only the first drawing module with that ID is
                     ' updated, because the loop exits after the match.
                     If modul.ID = pvm.ID Then
@@ -117,7 +117,7 @@ Namespace Renvotro.Modulfeld
         ''' <summary>
         ''' Konstruktor
         ''' </summary>
-        Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
             ' The constructor is private, so instances are only created from within this class.
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
 
@@ -187,7 +187,7 @@ Namespace Renvotro.Modulfeld
         Public ReadOnly Property AnzahlModuleInRandbereich() As Integer
             Get
                 Dim Anzahl As Integer = 0
-                For Each m As PVModul In Me.PvModule
+                For Each m As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
                     If LiegtModulAufDerRandaußenbegrenzung(m) Then
                         Anzahl += 1
                     End If

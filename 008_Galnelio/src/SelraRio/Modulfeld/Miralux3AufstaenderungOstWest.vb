@@ -198,7 +198,7 @@ Namespace SelraRio.Modulfeld
             Dim tVerschiebung_mm As Single
             Dim tSchienenbreiteEinfach_mm As Single
             Dim tReflektionsKey As Double
-            Dim tEreignisrechteck As New SortedDictionary(Of Double, List(Of Strecke))
+            Dim tEreignisrechteck As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             Dim tY As Double
             Dim tHoehe As Double
 
@@ -230,24 +230,24 @@ Namespace SelraRio.Modulfeld
                     tY2 = tPvGeneratorEinheit.Y_Unten_mm + tVerschiebung_mm - tSchienenbreiteEinfach_mm
 
                     If Not tEreignisrechteck.ContainsKey(tY1) Then
-                        tEreignisrechteck.Add(tY1, New List(Of Strecke))
+                        tEreignisrechteck.Add(tY1, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
                     If Not tEreignisrechteck.ContainsKey(tY2) Then
-                        tEreignisrechteck.Add(tY2, New List(Of Strecke))
+                        tEreignisrechteck.Add(tY2, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
 
                     tHoehe = tPvGeneratorEinheit.Laenge_mm
                     ' Because tHoehe equals Laenge_mm, tY reduces to X_Links_mm.
                     tY = tPvGeneratorEinheit.X_Links_mm + tPvGeneratorEinheit.Laenge_mm / 2 - tHoehe / 2
-                    tEreignisrechteck(tY1).Add(New Strecke(tY, tPvGeneratorEinheit.X_Links_mm + tHoehe))
-                    tEreignisrechteck(tY2).Add(New Strecke(tY, tPvGeneratorEinheit.X_Links_mm + tHoehe))
+                    tEreignisrechteck(tY1).Add(New Galnelio.Dachzeichnung.Strecke(tY, tPvGeneratorEinheit.X_Links_mm + tHoehe))
+                    tEreignisrechteck(tY2).Add(New Galnelio.Dachzeichnung.Strecke(tY, tPvGeneratorEinheit.X_Links_mm + tHoehe))
                 Next
             Next
 
             'In Schienen (Modulfeld) eintragen.
             'Für jede Höhenlage in tEreignisrechteck 
             'alle überdeckenden Strecken bilden
-            For Each tPair As KeyValuePair(Of Double, List(Of Strecke)) In tEreignisrechteck
+            For Each tPair As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In tEreignisrechteck
                 Dim tVereinigterStreckenZug As List(Of Galnelio.Dachzeichnung.Strecke)
                 Dim tRail As Galnelio.Dachzeichnung.Controls.Rail
 
@@ -413,7 +413,7 @@ Namespace SelraRio.Modulfeld
             Dim tGEFuerFelder = New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)(pvGeneratorEinheiten)
             ' Stays Nothing when there are no units, so the function then returns Nothing rather
             ' than an empty list.
-            Dim tModulFeld As List(Of Interfaces.IModulFeld) = Nothing
+            Dim tModulFeld As List(Of IModulFeld) = Nothing
             ' Each pass takes the first remaining unit, collects its whole connected field and
             ' removes it, so every unit ends up in exactly one field.
             While (tGEFuerFelder.Count > 0)
@@ -421,7 +421,7 @@ Namespace SelraRio.Modulfeld
                 Dim tZsmHngdeFeld As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
                 tZsmHngdeFeld = Miralux3AufstaenderungOstWest.erzeugeZusammenhaengendesFeld(CType(tGEFuerFelder.Item(0), PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl), tZsmHngdeFeld)
                 If tModulFeld Is Nothing Then
-                    tModulFeld = New List(Of Interfaces.IModulFeld)
+                    tModulFeld = New List(Of IModulFeld)
                 End If
 
                 tModulFeld.Add(New Miralux3AufstaenderungOstWest(

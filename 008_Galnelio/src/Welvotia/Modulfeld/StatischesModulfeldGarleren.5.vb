@@ -76,7 +76,7 @@ Namespace Welvotia.Modulfeld
         ''' </summary>
         ''' <param name="p_pvm">Das Modul.</param>
         ''' <returns>Die Bereichskonstante.</returns>
-        Private Function getDachbereich(ByVal p_pvm As PVModul) As Dachbereich
+        Private Function getDachbereich(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As Dachbereich
 
             Dim links, oben, rechts, unten As Boolean
             unten = False
@@ -273,7 +273,7 @@ Namespace Welvotia.Modulfeld
 
             Dim nachbarIDs As List(Of Integer)
             ' alle Module abhaengig von Ihrer Position bewerten
-            For Each pvm As PVModul In PvModule
+            For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
 
                 nachbarIDs = New List(Of Integer)
                 ' Each module gets its own list holding its ID, and all pieces of that module

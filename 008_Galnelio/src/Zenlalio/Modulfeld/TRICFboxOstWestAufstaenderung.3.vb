@@ -17,7 +17,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' </summary>
     Private Function SchieneNachDehungsfugeBauen(ByVal p_Referenzkante As Double, ByVal p_strecken As List(Of Strecke), ByVal p_Dehnungsfuge As Dehnungsfuge, ByVal p_Schienenbreite_m As Decimal, ByVal p_Skalierungsfaktor As Single, ByVal p_RoofElemente As RoofElemente,
                                                      ByVal p_schienenrichtung_quer As Boolean, ByVal p_ArtDerSchiene As enumArtDerSchiene) As List(Of Controls.Rail)
-        Dim list As New List(Of Rail)
+        Dim list As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
         ' Run values are in mm and rails in cm. Positions and lengths are divided by 10, and the
         ' rail width in m is multiplied by 100.
@@ -47,7 +47,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     For i = 0 To anzahlSchienen - 1
                         pos = New PointF((teilstrecke.Start + CDbl(((p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm) * i))) / 10, p_Referenzkante / 10)
                         size = New SizeF(p_Dehnungsfuge.XAbstandBeginnNach_mm / 10, p_Schienenbreite_m * 100)
-                        Dim schiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                        Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                         schiene.Selected = True
                         list.Add(schiene)
                         ' Each full piece uses up its own length plus one joint width. Whatever is
@@ -57,14 +57,14 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     'Restschiene
                     pos = New PointF((teilstrecke.Start + CDbl(((p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm) * anzahlSchienen))) / 10, p_Referenzkante / 10)
                     size = New SizeF(restlaenge / 10, p_Schienenbreite_m * 100)
-                    Dim restschiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                    Dim restschiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                     restschiene.Selected = True
                     list.Add(restschiene)
                 Else
 
                     pos = New PointF(teilstrecke.Start / 10, p_Referenzkante / 10)
                     size = New SizeF(teilstrecke.Laenge / 10, p_Schienenbreite_m * 100)
-                    Dim schiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                    Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                     schiene.Selected = True
                     list.Add(schiene)
                 End If
@@ -88,7 +88,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     For i = 0 To anzahlSchienen - 1
                         pos = New PointF(p_Referenzkante / 10, (teilstrecke.Start + CDbl(((p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * i))) / 10)
                         size = New SizeF(p_Schienenbreite_m * 100, p_Dehnungsfuge.YAbstandBeginnNach_mm / 10)
-                        Dim schiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                        Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                         schiene.Selected = True
                         list.Add(schiene)
                         restlaenge -= p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm
@@ -96,7 +96,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     'Restschiene
                     pos = New PointF(p_Referenzkante / 10, (teilstrecke.Start + CDbl(((p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * anzahlSchienen))) / 10)
                     size = New SizeF(p_Schienenbreite_m * 100, restlaenge / 10)
-                    Dim restschiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                    Dim restschiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                     restschiene.Selected = True
                     list.Add(restschiene)
 
@@ -104,7 +104,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
                     pos = New PointF(p_Referenzkante / 10, teilstrecke.Start / 10)
                     size = New SizeF(p_Schienenbreite_m * 100, teilstrecke.Laenge / 10)
-                    Dim schiene As New Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
+                    Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(pos, p_Skalierungsfaktor, p_RoofElemente, size, New List(Of Integer)(), p_ArtDerSchiene)
                     schiene.Selected = True
                     list.Add(schiene)
                 End If
@@ -154,7 +154,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' <summary>
     ''' New rails are appended to Schienen, and entries already in it are kept.
     ''' </summary>
-    Public Sub setzeModulschienen(ByRef Schienen As List(Of Rail), ByVal GenSpaltenVonLinks As SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte)),
+    Public Sub setzeModulschienen(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal GenSpaltenVonLinks As SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte)),
                                   ByVal SchienenbreiteEindimensional_m As Single,
                                   ByVal HorizontalAbstand_m As Single,
                                   ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single)

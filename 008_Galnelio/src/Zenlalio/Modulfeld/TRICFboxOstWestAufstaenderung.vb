@@ -16,33 +16,33 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
 #Region "Fields"
 
-    Private m_Schienen As List(Of Rail)
-    Private m_Stuetzen As List(Of Rail)
+    Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Private m_Stuetzen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
 #End Region 'Fields
 
 #Region "Properties"
 
-    Public Property Schienen() As List(Of Rail)
+    Public Property Schienen() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' Created on first access, so the getter never returns Nothing, even after Nothing was
             ' assigned through the setter.
             If m_Schienen Is Nothing Then
-                m_Schienen = New List(Of Rail)
+                m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return m_Schienen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Schienen = value
         End Set
     End Property
 
-    Public ReadOnly Property GrundSchienen As List(Of Rail)
+    Public ReadOnly Property GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' A new list is built on every call; adding or removing items here does not change
             ' Schienen, but the rail objects are shared.
-            Dim l_liste As New List(Of Rail)
-            For Each l_Schiene As Rail In Schienen
+            Dim l_liste As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
+            For Each l_Schiene As Galnelio.Dachzeichnung.Controls.Rail In Schienen
                 If l_Schiene.ArtDerSchiene = enumArtDerSchiene.Grundschiene Then
                     l_liste.Add(l_Schiene)
                 End If
@@ -57,16 +57,16 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property Stuetzen() As List(Of Rail)
+    Public Property Stuetzen() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' Created on first access, so the getter never returns Nothing, even after Nothing was
             ' assigned through the setter.
             If m_Stuetzen Is Nothing Then
-                m_Stuetzen = New List(Of Rail)
+                m_Stuetzen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return m_Stuetzen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Stuetzen = value
         End Set
     End Property
@@ -77,7 +77,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     Public ReadOnly Property PVGeneratorEinheiten As List(Of IGeneratorEinheit)
         Get
             Dim l_generatorEinheiten As New List(Of IGeneratorEinheit)
-            For Each l_Modul As PVModul In PvModule
+            For Each l_Modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 ' Each generator unit is listed once, in the order its first module appears in
                 ' PvModule.
                 If Not l_generatorEinheiten.Contains(l_Modul.PvGeneratorEinheit) Then
@@ -204,7 +204,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     Protected Overrides Function getHakenProQmTheoretisch() As Double
     End Function
 
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul,
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul,
                              p_Richtung As Galnelio.Typ.Richtung)
 
     End Sub
@@ -245,7 +245,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         setzeKlemmen()
     End Sub
 
-    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint))
+    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
         ' Appends to the existing rails without clearing, so calling this twice adds the same
         ' rails twice.
         Schienen.AddRange(p_schienen)
@@ -269,7 +269,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         'PVModulTRICF 
         For Each l_ModulTRICF As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule
             'für jedes gültige PVModul eine TRICFKlemme
-            For Each z_modul As PVModul In r_roofElemente.ListePVModule
+            For Each z_modul As Galnelio.Dachzeichnung.Controls.PVModul In r_roofElemente.ListePVModule
                 ' Only the first module in the roof list with the same generator unit id gets the
                 ' clamp; Exit For stops the search there.
                 If l_ModulTRICF.GeneratorEinheitId = z_modul.GeneratorEinheitId Then
@@ -286,7 +286,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 #End Region 'Methods
 
 #Region "dieses Gestellsystem kann zusammengesetze Modulfelder erzeugen"
-    Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul),
+    Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul),
                                                      ByVal p_HochkantAbstandHorizontal_mm As Double,
                                                      ByVal p_HochkantAbstandVertikal_mm As Double,
                                                      ByVal p_QuerAbstandHorizontal_mm As Double,
@@ -296,8 +296,8 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         'erzeuge einen Bereich (Modulzeile) für ZusammenHängende Generatoreinheiten
 
         'alle Hochkanten raus
-        Dim l_toRemoveModule As New List(Of PVModul)
-        For Each l_pvm As PVModul In p_ListeModule
+        Dim l_toRemoveModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        For Each l_pvm As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             If l_pvm.Hochkant = False Then
                 l_toRemoveModule.Add(l_pvm)
             End If
@@ -307,7 +307,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         Dim l_GE_s As New List(Of GeneratorEinheitControl)
         ' Collects each generator unit once, in first-seen order. Every module's unit must be a
         ' GeneratorEinheitControl, or the cast throws.
-        For Each l_pvm As PVModul In p_ListeModule
+        For Each l_pvm As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
             Dim l_pvge As GeneratorEinheitControl = CType(CObj(l_pvm.PvGeneratorEinheit), GeneratorEinheitControl)
             If Not l_GE_s.Contains(l_pvge) Then
                 l_GE_s.Add(l_pvge)
@@ -330,7 +330,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' setzt die Rails als Bodenschienen ein
     ''' </summary>
     Protected Sub setzeBodenschienen()
-        Dim l_ZugeschnitteneMontageschiene As Rail = Schnittoptimierung.KleinsteMontageschiene(Gestellsystem.TypeKurzeSchiene)
+        Dim l_ZugeschnitteneMontageschiene As Galnelio.Dachzeichnung.Controls.Rail = Schnittoptimierung.KleinsteMontageschiene(Gestellsystem.TypeKurzeSchiene)
         ' The short rail type supplies the cut rail; the smallest rail for the landscape length is
         ' passed as the second rail.
         setzeBodenschienenMuster2(l_ZugeschnitteneMontageschiene, Schnittoptimierung.KleinsteMontageschiene(Gestellsystem.Laenge(False)), QuerAbstandHorizontal_mm, QuerAbstandVertikal_mm, EinrueckungMontageschieneProzent)

@@ -18,7 +18,7 @@ Namespace Zenlalio.Modulfeld
     Partial Public Class TRICFboxSuedAufstaenderung
         Inherits PVscout.Gestellsystem.StatischesModulfeld
 
-        Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
 
@@ -27,30 +27,30 @@ Namespace Zenlalio.Modulfeld
         ''' <summary>
         ''' Liste der Schienen, die in dem Teilfeld montiert werden.
         ''' </summary>
-        Public Property Schienen As List(Of Rail)
+        Public Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
                 ' The list is created on first access, so this getter never returns Nothing.
-                If m_Schienen Is Nothing Then m_Schienen = New List(Of Rail)
+                If m_Schienen Is Nothing Then m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                 Return m_Schienen
             End Get
-            Set(ByVal value As List(Of Rail))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_Schienen = value
             End Set
         End Property
-        Private m_Schienen As List(Of Rail)
+        Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         ''' <summary>
         ''' Liste der Stuetzen, die in dem Teilfeld montiert werden.
         ''' </summary>
-        Public Property Stuetzen As List(Of Rail)
+        Public Property Stuetzen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Get
-                If m_Stuetzen Is Nothing Then m_Stuetzen = New List(Of Rail)
+                If m_Stuetzen Is Nothing Then m_Stuetzen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                 Return m_Stuetzen
             End Get
-            Set(ByVal value As List(Of Rail))
+            Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
                 m_Stuetzen = value
             End Set
         End Property
-        Private m_Stuetzen As List(Of Rail)
+        Private m_Stuetzen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
         Public ReadOnly Property Gestellsystem As PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung
             Get
@@ -164,7 +164,7 @@ Namespace Zenlalio.Modulfeld
                        Order By euX_Oben_mm).ToDictionary(Function(gg) gg.euX_Oben_mm, Function(gg) gg.GroupM.ToList)
 
             Dim countModuleInReihe As Int32
-            Dim tempList As List(Of PVModul)
+            Dim tempList As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             For Each modulListe In grp.Values
                 ' Modules inside the edge zones are not counted here. A row with at most one
                 ' module outside them stays whole.
@@ -175,11 +175,11 @@ Namespace Zenlalio.Modulfeld
                     _return(neueReihe.Y_Oben_mm).Add(neueReihe)
                 Else
                     'Modulreihen splitten 
-                    tempList = New List(Of PVModul)
+                    tempList = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                     ' A part row ends after each module whose right gap is not Normal, so that
                     ' module closes its part row. Modules that are not PVModulTRICF are not added
                     ' in this branch.
-                    For Each pv In modulListe
+                    For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In modulListe
                         Dim pvTRICF = TryCast(pv, PVModulTRICF)
                         If pvTRICF IsNot Nothing Then
 
@@ -190,7 +190,7 @@ Namespace Zenlalio.Modulfeld
                                 Dim teilReihe As New ModulReihe(tempList)
                                 If Not _return.ContainsKey(teilReihe.Y_Oben_mm) Then _return.Add(teilReihe.Y_Oben_mm, New List(Of ModulReihe))
                                 _return(teilReihe.Y_Oben_mm).Add(teilReihe)
-                                tempList = New List(Of PVModul)
+                                tempList = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                             End If
                         End If
                     Next
@@ -217,7 +217,7 @@ Namespace Zenlalio.Modulfeld
             Throw New NotSupportedException()
         End Function
 
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
             ' Rails cannot be extended in this mounting system.
             Throw New NotSupportedException()
         End Sub
@@ -275,7 +275,7 @@ Namespace Zenlalio.Modulfeld
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
 
-        Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint))
+        Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             Me.Schienen.AddRange(p_schienen)
         End Sub
 

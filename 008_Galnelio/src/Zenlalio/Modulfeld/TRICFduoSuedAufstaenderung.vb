@@ -33,7 +33,7 @@ Namespace Zenlalio.Modulfeld
         ''' Modulreihe wird um die Modulanzahl durch Anwendung verlängert.
         ''' </summary>
 #Region "ModulreihenVerlaengern"
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
 
             ' Rails of this frame cannot be extended module by module.
             Throw New NotSupportedException
@@ -56,7 +56,7 @@ Namespace Zenlalio.Modulfeld
                 End If
             End If
 
-            For Each modul As PVModul In PvModule
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 ' Only TRICF modules get spacing; other module types are skipped.
                 Dim tricfModul As Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(modul, Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
                 If tricfModul IsNot Nothing Then
@@ -125,7 +125,7 @@ Namespace Zenlalio.Modulfeld
 
             'In TRICF_Gestellmodule liegt jeweils pro Modulfeld ein Modul
             '(2014-09-02) Es können unterschiedliche Typen in TRICF_Gestellmodule sein
-            For Each m In From k_roofelement_module As PVModul In RoofElemente.ListePVModule _
+            For Each m In From k_roofelement_module As Galnelio.Dachzeichnung.Controls.PVModul In RoofElemente.ListePVModule _
                           Where k_roofelement_module.Beschreibung.StartsWith(R(Sprache.Schienen))
 
                 ' This reaches every matching module in RoofElemente, not only those of this
@@ -163,7 +163,7 @@ Namespace Zenlalio.Modulfeld
         ''' <summary>
         ''' Private, so instances can only be created from within this class.
         ''' </summary>
-        Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
 
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub
@@ -249,7 +249,7 @@ Namespace Zenlalio.Modulfeld
         Public ReadOnly Property AnzahlModuleInRandbereich() As Integer
             Get
                 Dim anzahlModuleRandbereich As Integer = 0
-                For Each modul As PVModul In Me.PvModule
+                For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
                     ' Only modules flagged as edge modules count, and an empty field gives 0.
                     If modul.IstRandmodul Then
                         anzahlModuleRandbereich += 1

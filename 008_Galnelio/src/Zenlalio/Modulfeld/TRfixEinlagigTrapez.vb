@@ -85,7 +85,7 @@ Public Class TRfixEinlagigTrapez
         r_bedarfsListe.AnzahlEndklemmen_St += Me.m_AnzahlEndklemmen
         r_bedarfsListe.AnzahlMittelklemmen_St += Me.m_AnzahlMittelklemmen
         ' Only selected rafter points are counted as fasteners.
-        r_bedarfsListe.AnzahlBefestigungsmittel_St = Befestiger.FindAll(Function(bfp As RafterPoint) bfp.Selected).Count
+        r_bedarfsListe.AnzahlBefestigungsmittel_St = Befestiger.FindAll(Function(bfp As Galnelio.Dachzeichnung.Controls.RafterPoint) bfp.Selected).Count
 
     End Sub
 
@@ -104,26 +104,26 @@ Public Class TRfixEinlagigTrapez
         Return anzahlAbrutschsicherung
     End Function
 
-    Private m_Schienen As List(Of Rail)
-    Public Property Schienen As List(Of Rail)
+    Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Public Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' The list is created lazily, so the getter never returns Nothing.
             If m_Schienen Is Nothing Then _
-          m_Schienen = New List(Of Rail)
+          m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             Return m_Schienen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Schienen = value
         End Set
     End Property
-    Private m_Befestiger As List(Of RafterPoint)
-    Public Property Befestiger As List(Of RafterPoint)
+    Private m_Befestiger As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
+    Public Property Befestiger As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         Get
             If m_Befestiger Is Nothing Then _
-          m_Befestiger = New List(Of RafterPoint)
+          m_Befestiger = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             Return m_Befestiger
         End Get
-        Set(ByVal value As List(Of RafterPoint))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             m_Befestiger = value
         End Set
     End Property
@@ -296,10 +296,10 @@ Public Class TRfixEinlagigTrapez
 
     End Function
 
-    Private Function getBefestigerTRFixLang(ByVal p_selectAll As Boolean) As List(Of RafterPoint)
-        Dim returnBfp As New List(Of RafterPoint)
+    Private Function getBefestigerTRFixLang(ByVal p_selectAll As Boolean) As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
+        Dim returnBfp As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
-        For Each i_Schiene As Rail In Schienen
+        For Each i_Schiene As Galnelio.Dachzeichnung.Controls.Rail In Schienen
             ' A rib belongs to a rail if either of its edges lies between the rail's ends. The
             ' ribs are sorted by their left edge.
             Dim dachKonstruktionenSchiene As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = (From dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach Where modDachzeichnung.between(i_Schiene.Left_cm, i_Schiene.Right_cm, dk.left_cm) OrElse modDachzeichnung.between(i_Schiene.Left_cm, i_Schiene.Right_cm, dk.right_cm) Order By dk.left_cm).ToList
@@ -309,7 +309,7 @@ Public Class TRfixEinlagigTrapez
             For Each i_Dachkonstruktion As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In dks
                 ' The candidate sits on the rib's left edge, at the rail's vertical centre.
                 Dim pLoc As New PointF(CSng(i_Dachkonstruktion.left_cm), i_Schiene.Top_cm + i_Schiene.Height * 0.5)
-                Dim NewFoundRafterpoint As RafterPoint = New RafterPoint(pLoc, RoofElemente.GetFactor, RoofElemente)
+                Dim NewFoundRafterpoint As Galnelio.Dachzeichnung.Controls.RafterPoint = New Galnelio.Dachzeichnung.Controls.RafterPoint(pLoc, RoofElemente.GetFactor, RoofElemente)
                 NewFoundRafterpoint.Selected = False
                 returnBfp.Add(NewFoundRafterpoint)
             Next
@@ -321,7 +321,7 @@ Public Class TRfixEinlagigTrapez
         ' When there are no more candidates than required points, or the caller asks for all of
         ' them, every candidate is selected and no thinning takes place.
         If returnBfp.Count <= Anzahl_Schnittpunkte OrElse p_selectAll Then
-            For Each i_BFP As RafterPoint In returnBfp
+            For Each i_BFP As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp
                 i_BFP.Selected = True
             Next
         Else
@@ -335,28 +335,28 @@ Public Class TRfixEinlagigTrapez
             GestellsystemFunktionen.selectiereBfpZickZack(returnBfp, Schienen, Nothing, divider)
             ' Rafter points are grouped by their horizontal position, so each group is one rib
             ' column across all rails, ordered from left to right.
-            Dim GruppenCollection As Dictionary(Of Single, List(Of RafterPoint)) = (From rp As RafterPoint In returnBfp Order By rp.Left_cm Group rp By rp.Left_cm Into Group Order By Left_cm).ToDictionary(Of Single, List(Of RafterPoint))(Function(rp) rp.Left_cm, Function(rp) rp.Group.ToList)
+            Dim GruppenCollection As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)) = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Order By rp.Left_cm Group rp By rp.Left_cm Into Group Order By Left_cm).ToDictionary(Of Single, List(Of RafterPoint))(Function(rp) rp.Left_cm, Function(rp) rp.Group.ToList)
 
             'anzahl bfp > Anzahl_Schnittpunkte -> selektiere die "mittigen" bfp nach Verteilung der Schienen 
             'anzahl bfp < Anzahl_Schnittpunkte -> selektiere alle bfp 
             Dim currentfoo As Integer = 1
             Dim currentBar As Integer = GruppenCollection.Count - 2
-            Dim currentCount As Integer = (From rp As RafterPoint In returnBfp Where rp.Selected).Count
+            Dim currentCount As Integer = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Where rp.Selected).Count
             While currentCount < Anzahl_Schnittpunkte
                 If currentfoo >= currentBar Then Exit While
 
-                For Each rp As RafterPoint In GruppenCollection.Values(currentfoo)
+                For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In GruppenCollection.Values(currentfoo)
                     rp.Selected = True
                 Next
-                currentCount = (From rp As RafterPoint In returnBfp Where rp.Selected).Count
+                currentCount = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Where rp.Selected).Count
                 currentfoo += 1
                 If currentCount > Anzahl_Schnittpunkte OrElse currentfoo >= currentBar Then Exit While
 
-                For Each rp As RafterPoint In GruppenCollection.Values(currentBar)
+                For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In GruppenCollection.Values(currentBar)
                     rp.Selected = True
                 Next
                 currentBar -= 1
-                currentCount = (From rp As RafterPoint In returnBfp Where rp.Selected).Count
+                currentCount = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Where rp.Selected).Count
             End While
         End If
 
@@ -364,8 +364,8 @@ Public Class TRfixEinlagigTrapez
     End Function
 
 
-    Private Function getSchienenTRFixLang() As List(Of Rail)
-        Dim returnRails As New List(Of Rail)
+    Private Function getSchienenTRFixLang() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Dim returnRails As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
         Dim laenge_Montageschiene_cm As Single = 2
         Dim factor As Single = RoofElemente.GetFactor()
@@ -400,13 +400,13 @@ Public Class TRfixEinlagigTrapez
                         abstandX_Anfang_cm = CType((pmodulreihe.X_Links_mm / 10) - laenge_Montageschiene_cm + ((CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10) + CSng(Me.Gestellsystem.Dehnungsfuge.xBreite_mm / 10)) * i), Single)
                         Dim Startpunkt As New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1)
 
-                        Dim teilRail As Rail = New Rail(Startpunkt, factor, RoofElemente, size)
+                        Dim teilRail As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(Startpunkt, factor, RoofElemente, size)
                         teilRail.Selected = True
                         returnRails.Add(teilRail)
 
                         Startpunkt = New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2)
 
-                        Dim teilRail2 As Rail = New Rail(Startpunkt, factor, RoofElemente, size)
+                        Dim teilRail2 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(Startpunkt, factor, RoofElemente, size)
                         teilRail2.Selected = True
                         returnRails.Add(teilRail2)
                         restlaengeSchiene_cm -= CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10 + Me.Gestellsystem.Dehnungsfuge.xBreite_mm / 10)
@@ -419,22 +419,22 @@ Public Class TRfixEinlagigTrapez
 
                     Dim lastStartpunkt As New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1)
 
-                    Dim lastRail As Rail = New Rail(lastStartpunkt, factor, RoofElemente, size)
+                    Dim lastRail As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(lastStartpunkt, factor, RoofElemente, size)
                     lastRail.Selected = True
                     returnRails.Add(lastRail)
 
                     lastStartpunkt = New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2)
 
-                    Dim lastRail2 As Rail = New Rail(lastStartpunkt, factor, RoofElemente, size)
+                    Dim lastRail2 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(lastStartpunkt, factor, RoofElemente, size)
                     lastRail2.Selected = True
                     returnRails.Add(lastRail2)
                 Else
 
-                    Dim fooBarRail As Rail = New Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
+                    Dim fooBarRail As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
                     fooBarRail.Selected = True
                     returnRails.Add(fooBarRail)
 
-                    Dim fooBarRail2 As Rail = New Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
+                    Dim fooBarRail2 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
                     fooBarRail2.Selected = True
                     returnRails.Add(fooBarRail2)
                 End If
@@ -449,21 +449,21 @@ Public Class TRfixEinlagigTrapez
 
     End Function
 
-    Private Function getBefestigerTRFixKurz(ByVal schienenstuecke As IList(Of Rail)) As List(Of RafterPoint)
+    Private Function getBefestigerTRFixKurz(ByVal schienenstuecke As IList(Of Galnelio.Dachzeichnung.Controls.Rail)) As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         Dim anzahl_clips As Integer
-        Dim returnBfp As New List(Of RafterPoint)
+        Dim returnBfp As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         ' The count is the generator area times fasteners per m², rounded up.
         anzahl_clips = CInt(Math.Ceiling(Me.GeneratorFlaeche_m2 * Me.Gestellsystem.HakenProQm))
         ' When four fasteners per piece would exceed the required count, each piece gets exactly
         ' two, one at each end, at the centre of the piece's 10 cm height. Otherwise, the
         ' rib-based placement is used with all candidates selected.
         If Schienen.Count * 4 > anzahl_clips Then
-            For Each pSchiene As Rail In schienenstuecke
+            For Each pSchiene As Galnelio.Dachzeichnung.Controls.Rail In schienenstuecke
                 Dim pLoc As New PointF(pSchiene.Left_cm, pSchiene.Top_cm + 5F)
-                Dim NewFoundRafterpoint As RafterPoint = New RafterPoint(pLoc, RoofElemente.GetFactor, RoofElemente)
+                Dim NewFoundRafterpoint As Galnelio.Dachzeichnung.Controls.RafterPoint = New Galnelio.Dachzeichnung.Controls.RafterPoint(pLoc, RoofElemente.GetFactor, RoofElemente)
                 NewFoundRafterpoint.Selected = True
                 Dim pLoc2 As New PointF(pSchiene.Right_cm, pSchiene.Top_cm + 5F)
-                Dim RafterPointRight As RafterPoint = New RafterPoint(pLoc2, RoofElemente.GetFactor, RoofElemente)
+                Dim RafterPointRight As Galnelio.Dachzeichnung.Controls.RafterPoint = New Galnelio.Dachzeichnung.Controls.RafterPoint(pLoc2, RoofElemente.GetFactor, RoofElemente)
                 RafterPointRight.Selected = True
                 returnBfp.Add(NewFoundRafterpoint)
                 returnBfp.Add(RafterPointRight)
@@ -475,8 +475,8 @@ Public Class TRfixEinlagigTrapez
         Return returnBfp
     End Function
 
-    Private Function getSchienenTRFixKurz() As List(Of Rail)
-        Dim returnRails As New List(Of Rail)
+    Private Function getSchienenTRFixKurz() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        Dim returnRails As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Dim laengeSchiene_cm As Single = 45F
         ' This is a fraction of the module length, not a length in cm. Pieces sit a quarter of the
         ' module length in from the top and bottom edges.
@@ -485,7 +485,7 @@ Public Class TRfixEinlagigTrapez
         Dim factor As Single = RoofElemente.GetFactor()
         For Each length As Double In ModulReihenVonOben.Keys 'Modulreihe
             For Each pmodulreihe As ModulReihe In ModulReihenVonOben(length)
-                For Each i_Module As PVModul In pmodulreihe.ModuleDerReihe
+                For Each i_Module As Galnelio.Dachzeichnung.Controls.PVModul In pmodulreihe.ModuleDerReihe
                     Dim abstandModulZuHoeheY_cm1 As Single = (i_Module.Top_cm + i_Module.Laenge_mm / 10F * laengeMontageSchiene_cm)
                     Dim abstandModulZuHoeheY_cm2 As Single = (i_Module.Bottom_cm - i_Module.Laenge_mm / 10F * laengeMontageSchiene_cm)
                     ' The left piece is centred on the module's left edge but never starts left of
@@ -494,18 +494,18 @@ Public Class TRfixEinlagigTrapez
                     ' The right piece is centred on the module's right edge but is kept fully
                     ' inside the roof's right edge.
                     Dim abstandX_Ende_cm As Single = Math.Min((i_Module.Right_cm - laengeSchiene_cm / 2F), (RoofElemente.Roofright_mm / 10F - laengeSchiene_cm))
-                    Dim fooBarRail As Rail = New Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
+                    Dim fooBarRail As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
                     fooBarRail.Selected = True
-                    Dim fooBarRail2 As Rail = New Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
+                    Dim fooBarRail2 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Anfang_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
                     fooBarRail2.Selected = True
                     returnRails.Add(fooBarRail)
                     returnRails.Add(fooBarRail2)
                     ' Right-edge pieces are added only at the end of a run, because a right
                     ' neighbour's left-edge pieces already cover the shared gap.
                     If (Not i_Module.hatRechtenNachbar) Then
-                        Dim fooBarRail3 As Rail = New Rail(New PointF(abstandX_Ende_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
+                        Dim fooBarRail3 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Ende_cm, abstandModulZuHoeheY_cm1), factor, RoofElemente, size)
                         fooBarRail3.Selected = True
-                        Dim fooBarRail4 As Rail = New Rail(New PointF(abstandX_Ende_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
+                        Dim fooBarRail4 As Galnelio.Dachzeichnung.Controls.Rail = New Galnelio.Dachzeichnung.Controls.Rail(New PointF(abstandX_Ende_cm, abstandModulZuHoeheY_cm2), factor, RoofElemente, size)
                         fooBarRail4.Selected = True
                         returnRails.Add(fooBarRail3)
                         returnRails.Add(fooBarRail4)

@@ -205,10 +205,10 @@ Namespace Zenlalio.Modulfeld
         Public Sub setzeSchienenMontageSchiene(ByRef Schienen As List(Of Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)),
                                                ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of ModulReihe)),
                                                ByVal EndklemmAbstand_m As Decimal, ByVal Schienenbreite_m As Decimal, ByVal skalierungsFaktor As Single,
-                                               ByVal RoofElemente As Dachzeichnung.RoofElemente, ByVal schienenrichtung_quer As Boolean,
+                                               ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal schienenrichtung_quer As Boolean,
                                                ByVal p_toleranz_m As Decimal, ByVal p_SchienenEinrueckungProzent As Double)
             Dim keys As List(Of Double)
-            Dim Schienenposition As New Dictionary(Of Double, List(Of Dachzeichnung.Strecke))
+            Dim Schienenposition As New Dictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             Dim i As Integer
             Dim modulReihenStaerke_mm, rail1_y, rail2_y, schienenlaenge_mm As Double
             Dim modulreihe As ModulReihe
@@ -216,7 +216,7 @@ Namespace Zenlalio.Modulfeld
             Dim ueberstandX_mm As Double
             Dim rail1_x_links As Double
             Dim rail1_x_rechts As Double
-            Dim schienenstrecke As Dachzeichnung.Strecke
+            Dim schienenstrecke As Galnelio.Dachzeichnung.Strecke
 
             Dim modulspalte As ModulSpalte
             Dim modulspaltenStaerke_mm, schienenlaenge_quer_mm, rail1_q, rail2_q As Double
@@ -248,21 +248,21 @@ Namespace Zenlalio.Modulfeld
                         ' share one list, so their segments go together into the expansion-joint
                         ' split. Rows differing by a fraction of a millimetre stay separate.
                         If Not Schienenposition.ContainsKey(rail1_y) Then
-                            Schienenposition.Add(rail1_y, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail1_y, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
                         Schienenposition(rail1_y).Add(schienenstrecke)
 
                         If Not Schienenposition.ContainsKey(rail2_y) Then
-                            Schienenposition.Add(rail2_y, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail2_y, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
                         Schienenposition(rail2_y).Add(schienenstrecke)
                     Next
                 Next
                 '!!!!!!!!!!!!!!!!!! Elementreihen zusammenfügen
-                For Each STRECKE As KeyValuePair(Of Double, List(Of Dachzeichnung.Strecke)) In Schienenposition
+                For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
                     ' All segments at one position are passed together, so rails are split at the
                     ' configured expansion joint as one line.
                     Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
@@ -286,22 +286,22 @@ Namespace Zenlalio.Modulfeld
                         rail2_y = rail1_y + schienenlaenge_mm
 
                         If Not Schienenposition.ContainsKey(rail1_q) Then
-                            Schienenposition.Add(rail1_q, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail1_q, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_y, rail2_y)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_y, rail2_y)
                         Schienenposition(rail1_q).Add(schienenstrecke)
 
                         If Not Schienenposition.ContainsKey(rail2_q) Then
-                            Schienenposition.Add(rail2_q, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail2_q, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_y, rail2_y)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_y, rail2_y)
                         Schienenposition(rail2_q).Add(schienenstrecke)
                     Next
                 Next
                 '!!!!!!!!!!!!!!!!!! Elementreihen zusammenfügen
-                For Each STRECKE As KeyValuePair(Of Double, List(Of Dachzeichnung.Strecke)) In Schienenposition
+                For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
                     Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
                 Next
             End If

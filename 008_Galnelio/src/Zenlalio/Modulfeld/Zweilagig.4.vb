@@ -337,7 +337,7 @@ Partial Public Class Zweilagig
 
                 ' A module takes this rail when its top lies at most 10 cm below the rail line and
                 ' its bottom is at or below it.
-                For Each pv In PvModule
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                     If pv.Top_cm <= Yuntereueisen + 10 AndAlso pv.Bottom_cm >= Yuntereueisen Then
                         UEisenGruppe.Add(pv)
                     End If
@@ -366,7 +366,7 @@ Partial Public Class Zweilagig
             Dim linksO As New List(Of Integer)
             Dim linksU As New List(Of Integer)
 
-            For Each pv In PvModule
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 Dim pvTop As Double = pv.Top_cm
                 ' The lower edge rail is pulled up by one support width. Example: a bottom at 250
                 ' cm and a width of 0.08 m give 242 cm.

@@ -11,9 +11,9 @@ Partial Public Class Zweilagig
 
 
 #Region "Membervariablen"
-    Private m_GrundSchienen As List(Of Rail)
-    Private m_ModultraegerSchienen As List(Of Rail)
-    Private m_BefestigungsPunkte As List(Of RafterPoint)
+    Private m_GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Private m_ModultraegerSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 #End Region
 
 #Region "Properties"
@@ -22,38 +22,38 @@ Partial Public Class Zweilagig
     ''' The getter never returns Nothing. A list set to Nothing is replaced by a new empty list on
     ''' the next read.
     ''' </summary>
-    Public Property GrundSchienen() As List(Of Rail)
+    Public Property GrundSchienen() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             If (Me.m_GrundSchienen Is Nothing) Then
-                Me.m_GrundSchienen = New List(Of Rail)
+                Me.m_GrundSchienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return Me.m_GrundSchienen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             Me.m_GrundSchienen = value
         End Set
     End Property
 
-    Public Property ModultraegerSchienen() As List(Of Rail)
+    Public Property ModultraegerSchienen() As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             If (Me.m_ModultraegerSchienen Is Nothing) Then
-                Me.m_ModultraegerSchienen = New List(Of Rail)
+                Me.m_ModultraegerSchienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return Me.m_ModultraegerSchienen
         End Get
-        Set(ByVal value As List(Of Rail))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             Me.m_ModultraegerSchienen = value
         End Set
     End Property
 
-    Public Property BefestigungsPunkte() As List(Of RafterPoint)
+    Public Property BefestigungsPunkte() As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         Get
             If (Me.m_BefestigungsPunkte Is Nothing) Then
-                Me.m_BefestigungsPunkte = New List(Of RafterPoint)
+                Me.m_BefestigungsPunkte = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
             End If
             Return Me.m_BefestigungsPunkte
         End Get
-        Set(ByVal value As List(Of RafterPoint))
+        Set(ByVal value As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
             Me.m_BefestigungsPunkte = value
         End Set
     End Property
@@ -86,7 +86,7 @@ Partial Public Class Zweilagig
     ''' <summary>
     ''' Private, so instances can only be created from inside this class.
     ''' </summary>
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub
 
@@ -136,20 +136,20 @@ Partial Public Class Zweilagig
 
 
     End Function
-    Public Overrides Sub schienenVerlaengern(p_Modul As PVModul, p_Richtung As Richtung)
+    Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Richtung)
 
         Dim mf As ModulField
         Dim isTemplateModul As Boolean
-        Dim listPvmsRechts As List(Of PVModul)
-        Dim listPvmsLinks As List(Of PVModul)
-        Dim listVorhandeneKonsolenJaa As List(Of PVModul)
+        Dim listPvmsRechts As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listPvmsLinks As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim listVorhandeneKonsolenJaa As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim intRef As Integer
 
         isTemplateModul = False
 
         Select Case p_Richtung
             Case Richtung.LINKS
-                For Each pvmRef As PVModul In Me.nachLinksVerlaengertePvms
+                For Each pvmRef As Galnelio.Dachzeichnung.Controls.PVModul In Me.nachLinksVerlaengertePvms
                     If (pvmRef.ModulID = p_Modul.ModulID) Then
                         isTemplateModul = True
                         Exit For
@@ -157,7 +157,7 @@ Partial Public Class Zweilagig
                 Next
 
             Case Richtung.RECHTS
-                For Each pvmRef As PVModul In Me.nachRechtsVerlaengertePvms
+                For Each pvmRef As Galnelio.Dachzeichnung.Controls.PVModul In Me.nachRechtsVerlaengertePvms
                     If (pvmRef.ModulID = p_Modul.ModulID) Then
                         isTemplateModul = True
                         Exit For
@@ -165,7 +165,7 @@ Partial Public Class Zweilagig
                 Next
 
             Case Richtung.UNTEN
-                For Each pvmRef As PVModul In Me.nachUntenVerlaengertePvms
+                For Each pvmRef As Galnelio.Dachzeichnung.Controls.PVModul In Me.nachUntenVerlaengertePvms
                     If (pvmRef.ModulID = p_Modul.ModulID) Then
                         isTemplateModul = True
                         Exit For
@@ -173,7 +173,7 @@ Partial Public Class Zweilagig
                 Next
 
             Case Richtung.OBEN
-                For Each pvmRef As PVModul In Me.nachObenVerlaengertePvms
+                For Each pvmRef As Galnelio.Dachzeichnung.Controls.PVModul In Me.nachObenVerlaengertePvms
                     If (pvmRef.ModulID = p_Modul.ModulID) Then
                         isTemplateModul = True
                         Exit For
@@ -187,15 +187,15 @@ Partial Public Class Zweilagig
             Exit Sub
         End If
 
-        listPvmsLinks = New List(Of PVModul)
-        listPvmsRechts = New List(Of PVModul)
+        listPvmsLinks = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        listPvmsRechts = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, listPvmsRechts, listPvmsLinks)
 
-        listVorhandeneKonsolenJaa = New List(Of PVModul)
+        listVorhandeneKonsolenJaa = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         ' Only the modules collected into the right-hand list are checked for extension here.
-        For Each pvm As PVModul In listPvmsRechts
-            Dim pvmTemp As PVModul = DirectCast(Me.getPvModulVonID(pvm.ModulID), PVModul)
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listPvmsRechts
+            Dim pvmTemp As Galnelio.Dachzeichnung.Controls.PVModul = DirectCast(Me.getPvModulVonID(pvm.ModulID), Galnelio.Dachzeichnung.Controls.PVModul)
             If (Me.IstZuVerlaengern(pvmTemp, p_Richtung)) Then
                 listVorhandeneKonsolenJaa.Add(pvmTemp)
             End If
@@ -221,7 +221,7 @@ Partial Public Class Zweilagig
 
         ' The modules just extended count as correct again, even if an earlier check had flagged
         ' them.
-        For Each pvm As PVModul In listVorhandeneKonsolenJaa
+        For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listVorhandeneKonsolenJaa
             pvm.istFehlerhaft = False
         Next
 
@@ -266,7 +266,7 @@ Partial Public Class Zweilagig
                 RandAbschließen()
                 IstHaveAlleBefestigungenVorhanden()
             Else
-                For Each pvm As PVModul In PvModule
+                For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                     pvm.istFehlerhaft = True
                 Next
             End If
@@ -291,10 +291,10 @@ Partial Public Class Zweilagig
 
     End Sub
 
-    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint))
+    Public Overrides Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal p_bfm As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))
 
         ' Every rail that is not a base rail is treated as a module carrier rail.
-        For Each schiene As Rail In p_schienen
+        For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In p_schienen
             If (schiene.ArtDerSchiene = enumArtDerSchiene.GRUNDSCHIENE) Then
                 Me.GrundSchienen.Add(schiene)
             Else

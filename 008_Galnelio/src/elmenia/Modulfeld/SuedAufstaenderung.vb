@@ -10,10 +10,10 @@ Namespace elmenia.Modulfeld
 Public Class SuedAufstaenderung
     Inherits StatischesModulfeld
 
-    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+    Public Overrides Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_HochkantAbstandHorizontal_mm As Double, p_HochkantAbstandVertikal_mm As Double, p_QuerAbstandHorizontal_mm As Double, p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
         ' In beiden Richtungen gibt es nur einen durchgehenden Abstand. Bedeutet, ein kombiniertes Modulfeld kann auch ein Hochkantfeld und ein Querfeld umfassen.
-        Dim l_ListeHochkantModule As New List(Of PVModul)
-        Dim l_ListeQuerModule As New List(Of PVModul)
+        Dim l_ListeHochkantModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim l_ListeQuerModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         ' Portrait and landscape modules are grouped in separate calls with their own gaps, so a
         ' field built here holds modules of one orientation.
         For Each l_modul In p_ListeModule
@@ -41,7 +41,7 @@ Public Class SuedAufstaenderung
         Return l_ModulFelder
     End Function
 
-    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
         Dim fassungsFehler As Double = 0.01
         Dim l_ohneFehler As Double = 1 + fassungsFehler
         ' A 1 % allowance widens the gap in which a module still counts as a neighbour, e.g. a 20
@@ -56,10 +56,10 @@ Public Class SuedAufstaenderung
             ' All four neighbour lists are reset for every module before the pair loop, because
             ' that loop also writes into the other module's lists and old links from an earlier
             ' call must not remain.
-            modul.LinkeNachbarn = New List(Of PVModul)
-            modul.RechteNachbarn = New List(Of PVModul)
-            modul.ObereNachbarn = New List(Of PVModul)
-            modul.UntereNachbarn = New List(Of PVModul)
+            modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            modul.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Next
         For Each modul In p_ListeModule
             X_links = modul.PositionInMM.X
@@ -154,15 +154,15 @@ KeinUntererNachbar:
 
         Next
         ' Alle möglichen Nachbarn gefunden und zugewiesen, nun sind die ModulFelder zu erzeugen.
-        Dim l_ZuZuordnendeModule As New List(Of PVModul)
+        Dim l_ZuZuordnendeModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         l_ZuZuordnendeModule.AddRange(p_ListeModule)
 
         Dim l_ListeModulFelder As List(Of IModulFeld) = Nothing
-        Dim l_ListeZusammenhaengenderModule As New List(Of PVModul)
+        Dim l_ListeZusammenhaengenderModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         ' Each pass builds one connected field from the first unassigned module and removes its
         ' members, so the loop ends once every module belongs to a field.
         Do While l_ZuZuordnendeModule.Count > 0
-            l_ListeZusammenhaengenderModule = New List(Of PVModul)
+            l_ListeZusammenhaengenderModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             l_ListeZusammenhaengenderModule = erzeugeZusammenhaengendesFeld(l_ZuZuordnendeModule(0), l_ListeZusammenhaengenderModule)
             If l_ListeModulFelder Is Nothing Then
                 l_ListeModulFelder = New List(Of IModulFeld)
@@ -194,16 +194,16 @@ KeinUntererNachbar:
         setzeModulSicherung()
     End Sub
 
-    Dim m_Schienen As List(Of Rail)
-    Public Property Schienen As List(Of Rail)
+    Dim m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
+    Public Property Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Get
             ' Created on first access, so callers never get Nothing unless Nothing was assigned.
             If m_Schienen Is Nothing Then
-                m_Schienen = New List(Of Rail)
+                m_Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             End If
             Return m_Schienen
         End Get
-        Set(value As List(Of Rail))
+        Set(value As List(Of Galnelio.Dachzeichnung.Controls.Rail))
             m_Schienen = value
         End Set
     End Property
@@ -222,12 +222,12 @@ KeinUntererNachbar:
         End Set
     End Property
 
-    Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As List(Of Rail), p_bfm As List(Of Controls.RafterPoint))
+    Public Overrides Sub setzeGestellsystemInModulfeld(p_schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), p_bfm As List(Of Controls.RafterPoint))
         ' Rails are appended, not replaced; the list is only emptied by setzeGestellsystem.
         Schienen.AddRange(p_schienen)
     End Sub
 
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
 
     End Sub
@@ -243,7 +243,7 @@ KeinUntererNachbar:
     ''' <summary>
     ''' Rails cannot be extended per module for this mounting system.
     ''' </summary>
-    Public Overrides Sub schienenVerlaengern(p_Modul As PVModul, p_Richtung As Galnelio.Typ.Richtung)
+    Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Galnelio.Typ.Richtung)
         Throw New NotSupportedException
     End Sub
 
@@ -338,12 +338,12 @@ KeinUntererNachbar:
         setzeBodenschienen(Schienen, ModulSpaltenVonLinks, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.HorizontalAbstand_m(False), RoofElemente, Skalierungsfaktor)
     End Sub
 
-    Public Sub setzeBodenschienen(ByRef Schienen As List(Of Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal skalierungsFaktor As Single) '#### Neuer Ansatz 24.01.2017
+    Public Sub setzeBodenschienen(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal skalierungsFaktor As Single) '#### Neuer Ansatz 24.01.2017
 
         ' Half of rail width plus horizontal gap, converted from m to mm, e.g. (0.04 + 0.02) * 500
         ' = 30 mm.
         Dim startabstand_mm As Single = (SchienenbreiteEindimensional_m + HorizontalAbstand_m) * 500
-        Dim l_Strecken As New SortedDictionary(Of Double, List(Of Strecke))
+        Dim l_Strecken As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
         ' durchlaufe Spaltenweise die Module. 
         Dim X_links, X_rechts As Double
@@ -357,16 +357,16 @@ KeinUntererNachbar:
                 X_links = findeKeyLinks(l_Strecken.Keys.ToList, l_modul.X_Links_mm - startabstand_mm, 2)
                 X_rechts = l_modul.X_Rechts_mm - startabstand_mm
 
-                If Not l_Strecken.ContainsKey(X_links) Then l_Strecken.Add(X_links, New List(Of Strecke))
-                If Not l_Strecken.ContainsKey(X_rechts) Then l_Strecken.Add(X_rechts, New List(Of Strecke))
-                l_Strecken(X_links).Add(New Strecke(l_modul.Y_Oben_mm, l_modul.Y_Unten_mm))
-                l_Strecken(X_rechts).Add(New Strecke(l_modul.Y_Oben_mm, l_modul.Y_Unten_mm))
+                If Not l_Strecken.ContainsKey(X_links) Then l_Strecken.Add(X_links, New List(Of Galnelio.Dachzeichnung.Strecke))
+                If Not l_Strecken.ContainsKey(X_rechts) Then l_Strecken.Add(X_rechts, New List(Of Galnelio.Dachzeichnung.Strecke))
+                l_Strecken(X_links).Add(New Galnelio.Dachzeichnung.Strecke(l_modul.Y_Oben_mm, l_modul.Y_Unten_mm))
+                l_Strecken(X_rechts).Add(New Galnelio.Dachzeichnung.Strecke(l_modul.Y_Oben_mm, l_modul.Y_Unten_mm))
             Next
         Next
         ' Für alle X exisitieren jetzt Listen von Kanten. Den Kanten eine Richtung zuweisen. Es ist von oben nach unten.
-        Dim l_xSegmente As List(Of Strecke)
+        Dim l_xSegmente As List(Of Galnelio.Dachzeichnung.Strecke)
         For Each l_x In l_Strecken
-            l_xSegmente = Strecke.bildeStrecken(l_x.Value)
+            l_xSegmente = Galnelio.Dachzeichnung.Strecke.bildeStrecken(l_x.Value)
             For Each l_strecke In l_xSegmente
                 ' Positions are divided by 10, turning mm into the drawing's units.
                 Dim Modulposition As New PointF(l_x.Key / 10, l_strecke.Start / 10)
@@ -397,10 +397,10 @@ KeinUntererNachbar:
         setzeModulSicherung(Schienen, ModulReihenVonOben, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.HorizontalAbstand_m(False), RoofElemente, Skalierungsfaktor)
     End Sub
 
-    Public Sub setzeModulSicherung(ByRef Schienen As List(Of Rail), ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of ModulReihe)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal skalierungsFaktor As Single)
+    Public Sub setzeModulSicherung(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of ModulReihe)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal skalierungsFaktor As Single)
 
         Dim startabstand_mm As Single = (SchienenbreiteEindimensional_m + HorizontalAbstand_m) * 500
-        Dim l_Strecken As New SortedDictionary(Of Double, List(Of Strecke))
+        Dim l_Strecken As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
         ' durchlaufe Zeilenweise die Module. 
         Dim Y_unten As Double
@@ -411,20 +411,20 @@ KeinUntererNachbar:
             Y_unten = l_Reihe(0).Y_Unten_mm
 
             For Each l_modul As ModulReihe In l_Reihe
-                If Not l_Strecken.ContainsKey(Y_unten) Then l_Strecken.Add(Y_unten, New List(Of Strecke))
+                If Not l_Strecken.ContainsKey(Y_unten) Then l_Strecken.Add(Y_unten, New List(Of Galnelio.Dachzeichnung.Strecke))
                 ' Each row's safety rail reaches 35 mm beyond both outer modules, e.g. a row from
                 ' 0 to 5000 mm gives a segment from -35 to 5035 mm.
-                l_Strecken(Y_unten).Add(New Strecke(l_modul.X_Links_mm - 35, l_modul.X_Rechts_mm + 35))
+                l_Strecken(Y_unten).Add(New Galnelio.Dachzeichnung.Strecke(l_modul.X_Links_mm - 35, l_modul.X_Rechts_mm + 35))
             Next
         Next
         ' Für alle Y exisitieren jetzt Listen von Kanten. Den Kanten eine Richtung zuweisen. 
-        Dim l_xSegmente As List(Of Strecke)
+        Dim l_xSegmente As List(Of Galnelio.Dachzeichnung.Strecke)
         For Each l_y In l_Strecken
-            l_xSegmente = Strecke.bildeStrecken(l_y.Value)
+            l_xSegmente = Galnelio.Dachzeichnung.Strecke.bildeStrecken(l_y.Value)
             For Each l_strecke In l_xSegmente
                 Dim Modulposition As New PointF(l_strecke.Start / 10, l_y.Key / 10)
                 Dim Modulgroesse As New SizeF(l_strecke.Laenge / 10, SchienenbreiteEindimensional_m * 100)
-                Dim myRail As New Rail(Modulposition, skalierungsFaktor, RoofElemente, Modulgroesse, New List(Of Integer), enumArtDerSchiene.Modulsicherung)
+                Dim myRail As New Galnelio.Dachzeichnung.Controls.Rail(Modulposition, skalierungsFaktor, RoofElemente, Modulgroesse, New List(Of Integer), enumArtDerSchiene.Modulsicherung)
                 ' Safety rails are added already selected.
                 myRail.Selected = True
                 Schienen.Add(myRail)

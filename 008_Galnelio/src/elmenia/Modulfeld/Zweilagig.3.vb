@@ -93,7 +93,7 @@ Partial Public Class Zweilagig
                     Continue For
                 End If
 
-                For Each pv In myPVs
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In myPVs
 
                     Dim yStartFinden = pv.Top_cm
                     Dim yEndeFinden = pv.Bottom_cm
@@ -145,7 +145,7 @@ Partial Public Class Zweilagig
                     Continue For
                 End If
 
-                For Each pv In myPVs
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In myPVs
                     Dim yPVInBefestigungsfeld = pv.Left_cm
                     Dim yPVInBefestigungsfeldEnd = pv.Right_cm
 
@@ -240,7 +240,7 @@ Partial Public Class Zweilagig
                     Continue For
                 End If
 
-                For Each pv In myPVs
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In myPVs
 
                     Dim yStartFinden = pv.Top_cm
                     Dim yEndeFinden = pv.Bottom_cm
@@ -318,7 +318,7 @@ Partial Public Class Zweilagig
                     Continue For
                 End If
 
-                For Each pv In myPVs
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In myPVs
                     Dim xPVInBefestigungsfeld = pv.Left_cm
                     Dim xPVInBefestigungsfeldEnd = pv.Right_cm
 
@@ -342,7 +342,7 @@ Partial Public Class Zweilagig
             ' Nun die übrigen Module in der Schrittweite Abtasten
             Dim verwendeteModuleOben As New List(Of Integer)
             Dim verwendeteModuleUnten As New List(Of Integer)
-            For Each pv In PvModule
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
 
                 Dim yStart = pv.Top_cm
                 ' The bottom rail is pulled up by the member width so it lies inside the module.

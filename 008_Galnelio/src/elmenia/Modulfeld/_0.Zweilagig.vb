@@ -150,13 +150,13 @@ Partial Public Class Zweilagig
     ''' </summary>
     ''' <param name="p_Modul">Modul, welches als Bezugspunkt genutzt wird</param>
     ''' <param name="p_Richtung">Richtung, in welche die Module verlängert werden sollen</param>
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, _
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, _
                                               ByVal p_Richtung As Richtung)
         Dim modulFeld As Galnelio.Dachzeichnung.Controls.ModulField
         Dim inderModulneuModulVorhanden As Boolean
-        Dim referenzModule As List(Of PVModul)
-        Dim gegenueberModule As List(Of PVModul)
-        Dim neueModule As List(Of PVModul)
+        Dim referenzModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim gegenueberModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim neueModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim indexModulfeld As Integer
 
         inderModulneuModulVorhanden = False
@@ -164,28 +164,28 @@ Partial Public Class Zweilagig
         ' Prüfen, ob das Modul bereits in diese Richtung verlängert wurde
         Select Case p_Richtung
             Case Richtung.LINKS
-                For Each pv As PVModul In nachLinksVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachLinksVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.RECHTS
-                For Each pv As PVModul In nachRechtsVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachRechtsVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.UNTEN
-                For Each pv As PVModul In nachUntenVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachUntenVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.OBEN
-                For Each pv As PVModul In nachObenVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachObenVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
@@ -199,8 +199,8 @@ Partial Public Class Zweilagig
             Exit Sub
         End If
 
-        gegenueberModule = New List(Of PVModul)
-        referenzModule = New List(Of PVModul)
+        gegenueberModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        referenzModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         ' sich die Referenzmodule holen
         Roofelemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, _
@@ -208,11 +208,11 @@ Partial Public Class Zweilagig
                                                                                   referenzModule, _
                                                                                   gegenueberModule)
 
-        neueModule = New List(Of PVModul)
-        For Each pv1 As PVModul In referenzModule
+        neueModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        For Each pv1 As Galnelio.Dachzeichnung.Controls.PVModul In referenzModule
             ' The reference module is looked up again by ID, so the module instance held by this
             ' field is the one checked and extended.
-            Dim neuesModul As PVModul = getModulByID(pv1.ID)
+            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModulByID(pv1.ID)
             If kannVerlaengertWerden(neuesModul, p_Richtung) Then
                 neueModule.Add(neuesModul)
             End If
@@ -234,7 +234,7 @@ Partial Public Class Zweilagig
         ' extended rails.
         GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, Hochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
-        For Each pv As PVModul In neueModule
+        For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In neueModule
             pv.CanSetPvmsItemsNow = False
         Next
 
@@ -292,7 +292,7 @@ Partial Public Class Zweilagig
                 Return
             End If
 
-            For Each pvModul As PVModul In PvModule
+            For Each pvModul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 pvModul.CanSetPvmsItemsNow = True
             Next
 
@@ -354,7 +354,7 @@ Partial Public Class Zweilagig
     ''' <summary>
     ''' Private, so new instances can only be created from within this class.
     ''' </summary>
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub
 

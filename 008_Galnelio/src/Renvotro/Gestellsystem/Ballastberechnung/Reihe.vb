@@ -1,0 +1,12 @@
+Namespace Renvotro.Gestellsystem.Ballastberechnung
+
+    ''' <summary>
+    ''' Lage der Modulreihe im Feld fuer die Kraftbeiwerte-Tabellen.
+    ''' </summary>
+    Public Enum Reihe
+        ErsteUndZweiteNordreihe
+        ErsteUndZweiteRandreihe
+        InnereReihen
+    End Enum
+
+End Namespace
