@@ -376,7 +376,7 @@ Public Class ReLightOstWestAufstaenderung
 
 #Region "Zusammenfassen zusammenhängender Generatoreinheiten"
 
-    Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of PVscout.Gestellsystem.IXRATEC.GeneratorEinheitControl), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of PVscout.Gestellsystem.IXRATEC.GeneratorEinheitControl), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
 
 
         Dim ToleranzProzent As Double = 0.01

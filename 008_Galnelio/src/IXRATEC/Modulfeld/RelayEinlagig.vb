@@ -76,13 +76,13 @@ Namespace IXRATEC.Modulfeld
                 ' other roof uses its horizontal ones. DachKonstruktionenAusrichtungVertikal must
                 ' report the same orientation.
                 If Not DatenZeichnung.HochsickenAnzeigen OrElse Not DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-                    If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-                        Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+                    If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+                        Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
                     Else
                         Return getHorizontaleDk()
                     End If
                 End If
-                Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
+                Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
             End Get
         End Property
 
@@ -91,7 +91,7 @@ Namespace IXRATEC.Modulfeld
                 ' True exactly when DachKonstruktionen returns vertical elements.
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return True
-                ElseIf DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                ElseIf DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return True
                 End If
                 Return False
@@ -103,7 +103,7 @@ Namespace IXRATEC.Modulfeld
             Get
                 ' These two coverings skip the table lookup and report Decimal.MaxValue instead of
                 ' a per-square-metre value.
-                If (DatenZeichnung.Dacheindeckung = Typ.Dacheindeckung.BLECHFALZ) Or (DatenZeichnung.Dacheindeckung = Typ.Dacheindeckung.KALZIPDACH) Then Return Decimal.MaxValue
+                If (DatenZeichnung.Dacheindeckung = Galnelio.Typ.Dacheindeckung.BLECHFALZ) Or (DatenZeichnung.Dacheindeckung = Galnelio.Typ.Dacheindeckung.KALZIPDACH) Then Return Decimal.MaxValue
                 Return CDec(getHakenProQmTheoretisch())
             End Get
         End Property
@@ -279,9 +279,9 @@ Namespace IXRATEC.Modulfeld
             autoverlaengern = True
             ' Both branches reduce to one rule: on a PFETTENDACH, rails are extended automatically
             ' only when Hochsicken are shown and the fastening sits on the roof covering.
-            If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
+            If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                 autoverlaengern = False
-            ElseIf DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.HochsickenAnzeigen Then
+            ElseIf DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.HochsickenAnzeigen Then
                 autoverlaengern = False
             End If
 
@@ -473,7 +473,7 @@ Namespace IXRATEC.Modulfeld
             r_bedarfsListe.AnzahlBefestigungsmittel_St += anzahlBefestigungsmittel
             ' Only framed modules get anti-slip supports. For any other frame type the count is
             ' set to 0.
-            If Me.Gestellsystem.Modul.ModulRahmen = Typ.PVModulrahmen.RAHMEN Then
+            If Me.Gestellsystem.Modul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
                 r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St = getAnzAbrutschsicherung()
             Else
                 r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St = 0

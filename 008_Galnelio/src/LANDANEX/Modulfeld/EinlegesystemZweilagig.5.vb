@@ -54,7 +54,7 @@ Namespace LANDANEX.Modulfeld
             Return False
         End Function
 
-        Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                                                                    ByVal p_AbstandHorizontal_mm As Double, _
                                                                    ByVal p_AbstandVertikal_mm As Double, _
                                                                    ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)

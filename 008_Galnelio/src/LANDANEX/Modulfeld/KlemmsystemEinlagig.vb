@@ -223,7 +223,7 @@ Namespace LANDANEX.Modulfeld
             Galnelio.Dachzeichnung.RoofElemente.UeberschrittenenKragarmPruefen(l_MaxErlaubterKragarm, l_ShieneAbstand, PvModule, Schienen, BefestigungsPunkte, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente), Hakenart)
         End Sub
 
-        Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As System.Collections.Generic.ICollection(Of IModulFeld)
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As System.Collections.Generic.ICollection(Of IModulFeld)
             Dim dblgenauigkeit As Double = 0.01
             ' Widens both gaps by 1 %, so a gap of 20 mm becomes 20.2 mm. Modules spaced exactly
             ' at the gap still count as neighbours despite rounding in their positions.

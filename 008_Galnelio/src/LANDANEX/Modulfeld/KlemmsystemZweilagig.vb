@@ -718,7 +718,7 @@ Namespace LANDANEX.Modulfeld
         ''' neighbour lists on every module are rebuilt here and then read by
         ''' erzeugeZusammenhaengendesFeld.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
             Dim margin As Double = 0.01
             ' The allowed gap is widened by 1 % so a gap exactly at the configured spacing still
             ' counts despite rounding. Example: 20 mm becomes 20.2 mm.

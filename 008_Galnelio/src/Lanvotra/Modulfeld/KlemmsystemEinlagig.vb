@@ -48,9 +48,9 @@ Public Class KlemmsystemEinlagig
             ' with fixing on the covering and rafter roofs use vertical members, and everything
             ' else uses horizontal ones.
             If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-                Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
-            ElseIf MyBase.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-                Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+                Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
+            ElseIf MyBase.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+                Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
             Else
                 Return getHorizontaleDk()
             End If
@@ -60,7 +60,7 @@ Public Class KlemmsystemEinlagig
     Private ReadOnly Property DachKonstruktionenAusrichtungVertikal() As Boolean
         Get
             If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return True
-            If MyBase.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then Return True
+            If MyBase.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then Return True
             Return False
         End Get
     End Property
@@ -248,9 +248,9 @@ Public Class KlemmsystemEinlagig
         Dim dkZulaessig As Boolean = True
         ' A purlin roof counts as a non-permissible construction unless standing seams are shown
         ' and fixing is on the roof covering.
-        If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
+        If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
             dkZulaessig = False
-        ElseIf MyBase.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not MyBase.DatenZeichnung.HochsickenAnzeigen Then
+        ElseIf MyBase.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not MyBase.DatenZeichnung.HochsickenAnzeigen Then
             dkZulaessig = False
         End If
 

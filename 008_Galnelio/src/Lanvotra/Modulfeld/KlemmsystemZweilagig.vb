@@ -116,10 +116,10 @@ Namespace Lanvotra.Modulfeld
                 ' rafter-roof case. These conditions must stay in step with
                 ' DachKonstruktionenAusrichtungVertikal and with BreiteDK_cm and AbstandDK_cm.
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
                 End If
-                If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+                If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
                 End If
                 Return getHorizontaleDk()
             End Get
@@ -131,7 +131,7 @@ Namespace Lanvotra.Modulfeld
                 ' Must give True for exactly the cases in which DachKonstruktionen returns
                 ' vertical structures.
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return True
-                If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then Return True
+                If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then Return True
                 Return False
             End Get
         End Property
@@ -318,28 +318,28 @@ Namespace Lanvotra.Modulfeld
         Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Typ.Richtung)
             Dim schonVerlaengert As Boolean = False
             Select Case p_Richtung
-                Case Typ.Richtung.LINKS
+                Case Galnelio.Typ.Richtung.LINKS
                     For Each m As PVModul In nachLinksVerlaengertePvms
                         If m.ID = p_Modul.ID Then
                             schonVerlaengert = True
                             Exit For
                         End If
                     Next
-                Case Typ.Richtung.RECHTS
+                Case Galnelio.Typ.Richtung.RECHTS
                     For Each m As PVModul In nachRechtsVerlaengertePvms
                         If m.ID = p_Modul.ID Then
                             schonVerlaengert = True
                             Exit For
                         End If
                     Next
-                Case Typ.Richtung.UNTEN
+                Case Galnelio.Typ.Richtung.UNTEN
                     For Each m As PVModul In nachUntenVerlaengertePvms
                         If m.ID = p_Modul.ID Then
                             schonVerlaengert = True
                             Exit For
                         End If
                     Next
-                Case Typ.Richtung.OBEN
+                Case Galnelio.Typ.Richtung.OBEN
                     For Each m As PVModul In nachObenVerlaengertePvms
                         If m.ID = p_Modul.ID Then
                             schonVerlaengert = True
@@ -581,9 +581,9 @@ Namespace Lanvotra.Modulfeld
             Dim kraftEntlasten As Boolean = True
             ' Load relief is off for purlin roofs unless seams are shown and fastening is on the
             ' roof covering; it is on for every other roof.
-            If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
+            If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                 kraftEntlasten = False
-            ElseIf DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.HochsickenAnzeigen Then
+            ElseIf DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not DatenZeichnung.HochsickenAnzeigen Then
                 kraftEntlasten = False
             End If
 
@@ -842,8 +842,8 @@ Namespace Lanvotra.Modulfeld
                 If p_ModuleHochkantMontiert Then Return True
                 Return False
             End If
-            If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH AndAlso p_ModuleHochkantMontiert Then Return True
-            If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not p_ModuleHochkantMontiert Then Return True
+            If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH AndAlso p_ModuleHochkantMontiert Then Return True
+            If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not p_ModuleHochkantMontiert Then Return True
             Return False
         End Function
 

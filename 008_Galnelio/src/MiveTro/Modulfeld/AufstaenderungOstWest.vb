@@ -263,7 +263,7 @@ Public Class AufstaenderungOstWest
 	''' <summary>
 	''' Fasst benachbarte Generatoreinheiten zu zusammenhängenden Modulfeldern zusammen.
 	''' </summary>
-	Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of GeneratorEinheitControl), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+	Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of GeneratorEinheitControl), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
 		' Spacings are widened by 1% so that rounding does not break adjacency. For example, 20 mm
 		' becomes 20.2 mm. The parameters are ByVal, so the caller's values stay unchanged.
 		Dim toleranzInProzent As Double = 0.01

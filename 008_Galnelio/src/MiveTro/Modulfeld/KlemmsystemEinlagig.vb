@@ -62,7 +62,7 @@ Namespace MiveTro.Modulfeld
             Get
                 If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return True
-                ElseIf Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                ElseIf Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return True
                 End If
                 Return False
@@ -211,9 +211,9 @@ Namespace MiveTro.Modulfeld
             Dim l_KragarmBeachten As Boolean = True
             ' On a purlin roof the cantilever check runs only when seams are shown and fastening
             ' is on the roof covering. Every other roof type is always checked.
-            If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
+            If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                 l_KragarmBeachten = False
-            ElseIf Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.HochsickenAnzeigen Then
+            ElseIf Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.HochsickenAnzeigen Then
                 l_KragarmBeachten = False
             End If
 

@@ -1040,7 +1040,7 @@ Namespace Obrotor.Modulfeld
         ''' field. Example: a 20 mm spacing accepts gaps up to 21 mm. Returns Nothing, not an empty
         ''' list, when no field was built.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder(p_generatorEinheiten As ICollection(Of GeneratorEinheitControl), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_generatorEinheiten As ICollection(Of GeneratorEinheitControl), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
             Dim toleranzProzent As Double = 0.05
             p_AbstandHorizontal_mm = (1 + toleranzProzent) * p_AbstandHorizontal_mm
             p_AbstandVertikal_mm = (1 + toleranzProzent) * p_AbstandVertikal_mm

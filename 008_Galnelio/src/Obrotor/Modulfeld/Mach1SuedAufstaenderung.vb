@@ -1032,7 +1032,7 @@ Public Class Mach1SuedAufstaenderung
     '------------------------------------------------------------------------------------------------------------------------------
     ' Zusammenfassen der Spalte und Reihe unterscheidet nach Hochkant oder nicht.
     '------------------------------------------------------------------------------------------------------------------------------
-    Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
         ' Gaps are widened by 1%, so 20 mm becomes 20.2 mm and neighbours at exactly the nominal
         ' gap are still found despite rounding.
         Dim tol As Double = 0.01

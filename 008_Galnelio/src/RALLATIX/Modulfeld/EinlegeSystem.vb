@@ -1455,7 +1455,7 @@ Namespace RALLATIX.Modulfeld
         ''' Builds connected fields from modules of one orientation. It first links neighbours in
         ''' all four directions, then splits the modules into connected groups.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder( _
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder( _
                 ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                 ByVal p_AbstandHorizontal_mm As Double, _
                 ByVal p_AbstandVertikal_mm As Double, _

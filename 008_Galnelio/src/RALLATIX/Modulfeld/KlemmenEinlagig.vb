@@ -717,7 +717,7 @@ Partial Public Class KlemmenEinlagig
     ''' that gaps a little over the nominal spacing still count as touching: a 20 mm spacing becomes
     ''' 20.2 mm. The ByVal parameters are changed only locally.
     ''' </summary>
-    Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
         Dim MODULVERGROESSERUNG_PROZENT As Double = 0.01
         p_AbstandHorizontal_mm *= 1 + MODULVERGROESSERUNG_PROZENT
         p_AbstandVertikal_mm *= 1 + MODULVERGROESSERUNG_PROZENT

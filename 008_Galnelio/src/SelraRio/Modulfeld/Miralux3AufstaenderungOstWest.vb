@@ -320,7 +320,7 @@ Namespace SelraRio.Modulfeld
 
         End Function
 
-        Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl), _
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl), _
                                                             ByVal p_AbstandHorizontal_mm As Double, _
                                                             ByVal p_AbstandVertikal_mm As Double, _
                                                             ByRef r_dach As UserRoofComplete) As System.Collections.Generic.ICollection(Of IModulFeld)

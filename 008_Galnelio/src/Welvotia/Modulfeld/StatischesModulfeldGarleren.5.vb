@@ -104,7 +104,7 @@ Namespace Welvotia.Modulfeld
                 rechts = True
             End If
 
-            If Me.Dach.Dachart = Typ.Dachart.PULTDACH Then
+            If Me.Dach.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
 
                 ' On a PULTDACH, top and bottom count alike. Touching one of them or one side is
                 ' an edge zone, and touching both kinds is a corner.
@@ -157,7 +157,7 @@ Namespace Welvotia.Modulfeld
             Sogbeiwert = 0
 
             ' Beiwert abhängig von Dachart und Dachbereich
-            If Me.Dach.Dachart = Typ.Dachart.PULTDACH Then
+            If Me.Dach.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
 
                 Select Case p_bereich
                     Case Dachbereich.NORMAL_BEREICH

@@ -16,11 +16,11 @@ Namespace Zenlalio.Modulfeld
                 ' covering, the sheet-metal layout wins even on a rafter roof. The list is rebuilt
                 ' on every access.
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
                 End If
 
-                If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+                If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
                 End If
 
                 Return getHorizontaleDk()
@@ -64,7 +64,7 @@ Namespace Zenlalio.Modulfeld
                     Return True
                 End If
 
-                If Gestellsystem.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If Gestellsystem.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return True
                 End If
 

@@ -258,11 +258,11 @@ Namespace welvinex.Modulfeld
 						AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung _
 				Then
 
-					Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
+					Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
 
-				ElseIf Me.DatenZeichnung.DachKonstruktion Is Typ.Dachkonstruktion.SPARRENDACH Then
+				ElseIf Me.DatenZeichnung.DachKonstruktion Is Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
 
-					Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+					Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
 
 				End If
 
@@ -283,7 +283,7 @@ Namespace welvinex.Modulfeld
 					Return True
 				End If
 
-				If Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+				If Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
 					Return True
 				End If
 

@@ -239,7 +239,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
 
 
     <MethodImpl(MethodImplOptions.NoInlining)> _
-    Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Controls.PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
         ' Widens both gaps by 1 % so modules placed exactly at the nominal gap still count as
         ' neighbours despite rounding; e.g. 20 mm becomes 20.2 mm.
         Dim addi As Double = 0.01

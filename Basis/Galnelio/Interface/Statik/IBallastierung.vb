@@ -13,6 +13,11 @@ Namespace Galnelio.Interface.Statik
         ReadOnly Property Blau As Double
         ReadOnly Property Orange As Double
         ReadOnly Property Gelb As Double
+        Property Ballast_kg() As Double
+        Property Ballast_Verteilt_Links_kg() As Double
+        Property Ballast_Verteilt_Oben_kg() As Double
+        Property Ballast_Verteilt_Rechts_kg() As Double
+        Property Ballast_Verteilt_Unten_kg() As Double
     End Interface
 
 End Namespace
