@@ -9,7 +9,7 @@ Partial Class Rail
         End Sub
 
         Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_Size_cm As SizeF, _
-                       ByVal p_ModulfeldIDList As Object, ByVal p_Art As Object)
+                       Optional ByVal p_ModulfeldIDList As Object = Nothing, Optional ByVal p_Art As Object = Nothing)
             MyBase.New()
             Me.parentRoofElemente = p_Parent
             m_positionInCM = p_Position_cm

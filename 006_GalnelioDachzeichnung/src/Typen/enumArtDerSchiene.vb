@@ -22,4 +22,18 @@ Public Enum enumArtDerSchiene
     SchieneOberSolarmodul
     Unterschiene
     VertikaleSchiene
+    Modulsicherung
+    ModuleSpaltenweise
+    ModuleReihenweise
+    BallastSchiene
+    Horizintal
+    Klickbox
+    Modulklemmschiene
+    Modulschiene
+    MontageSchieneVonLinks
+    MontageSchieneVonOben
+    StockSchiene
+    Stuetze
+    Traverse
+    Untergrund
 End Enum

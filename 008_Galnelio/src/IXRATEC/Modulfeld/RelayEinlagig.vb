@@ -346,7 +346,7 @@ Namespace IXRATEC.Modulfeld
         ''' </summary>
         ''' <param name="p_Modul">Modul von welchen die Verlängerung ausgehen</param>
         ''' <param name="p_Richtung">Richtung in welchen verlängert werden soll: nur Hoch oder nur Runter</param>
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
             Dim modulFeld As ModulField
             Dim listDachkonstruktionen As List(Of Dachkonstruktion)
             Dim listObereModule As List(Of PVModul)

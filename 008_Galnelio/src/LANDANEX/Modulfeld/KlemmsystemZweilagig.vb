@@ -299,7 +299,7 @@ Namespace LANDANEX.Modulfeld
         ''' in that direction is ignored, so repeated calls do not lengthen rails twice.
         ''' </summary>
         Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Galnelio.Typ.Richtung)
-            Dim modulFeld As ModulField
+            Dim modulFeld As Galnelio.Dachzeichnung.Controls.ModulField
             Dim bereitsVerlaengert As Boolean
             Dim moduleGleicherKante As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim moduleRestlich As List(Of Galnelio.Dachzeichnung.Controls.PVModul)

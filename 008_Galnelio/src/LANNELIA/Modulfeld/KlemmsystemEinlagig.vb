@@ -71,7 +71,7 @@ Namespace LANNELIA.Modulfeld
         End Function
 
         Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
-            Dim AktuellesModulFeld As ModulField
+            Dim AktuellesModulFeld As Galnelio.Dachzeichnung.Controls.ModulField
             Dim PvModuleAufUeberstand As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim PvModuleDieVerlaengertWerden As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim PvModuleAufFeldVerlaengern As List(Of Galnelio.Dachzeichnung.Controls.PVModul)

@@ -390,7 +390,7 @@ Public Class KlemmsystemEinlagig
     ''' Modules along the same edge as p_Modul in p_Richtung are mapped by ID onto this field's own
     ''' module instances, and only those relevant for extension are kept.
     ''' </summary>
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Typ.Richtung)
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
         Dim module_s As Dachzeichnung.Controls.ModulField = Nothing
         Dim dachkonstrukionen_s As List(Of Dachzeichnung.Controls.Dachkonstruktion)
 

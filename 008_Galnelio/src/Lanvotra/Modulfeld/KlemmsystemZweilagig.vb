@@ -315,7 +315,7 @@ Namespace Lanvotra.Modulfeld
         ''' Extends the rails at one edge of a module. A module already extended in the given
         ''' direction is skipped, so the same edge is never extended twice.
         ''' </summary>
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
             Dim schonVerlaengert As Boolean = False
             Select Case p_Richtung
                 Case Galnelio.Typ.Richtung.LINKS

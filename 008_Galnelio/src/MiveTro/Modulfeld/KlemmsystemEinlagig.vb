@@ -370,7 +370,7 @@ L03:            Next
             Return 1
         End Function
 
-        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Typ.Richtung)
+        Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
             Dim l_roofFeld As Dachzeichnung.Controls.ModulField = Nothing
             Dim l_DkKreuzungspunkte As List(Of Dachzeichnung.Controls.Dachkonstruktion)
             Dim l_ModuleMitSpezifischerKanteLinks, l_ModuleMitSpezifischerKanteRechts As List(Of Dachzeichnung.Controls.PVModul)

@@ -383,7 +383,7 @@ Public Class Mach1SuedAufstaenderung
             For Each abschnitt In strecken
                 Dim startPos As New PointF(CSng(abschnitt.Start), CSng(key.Key))
                 Dim size As New SizeF(CSng(abschnitt.Laenge), CSng(Me.Gestellsystem.SchienenbreiteEindimensional_m * 100))
-                Dim schiene As Rail = New Rail(startPos, Skalierungsfaktor, RoofElemente, size, New List(Of Integer), enumArtDerSchiene.Modultrager)
+                Dim schiene As Rail = New Rail(startPos, Skalierungsfaktor, RoofElemente, size, New List(Of Integer), enumArtDerSchiene.Modultraeger)
                 schiene.Selected = True
                 Schienen.Add(schiene)
             Next

@@ -335,7 +335,7 @@ Public Class TRfixEinlagigTrapez
             GestellsystemFunktionen.selectiereBfpZickZack(returnBfp, Schienen, Nothing, divider)
             ' Rafter points are grouped by their horizontal position, so each group is one rib
             ' column across all rails, ordered from left to right.
-            Dim GruppenCollection As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)) = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Order By rp.Left_cm Group rp By rp.Left_cm Into Group Order By Left_cm).ToDictionary(Of Single, List(Of RafterPoint))(Function(rp) rp.Left_cm, Function(rp) rp.Group.ToList)
+            Dim GruppenCollection As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)) = (From rp As Galnelio.Dachzeichnung.Controls.RafterPoint In returnBfp Order By rp.Left_cm Group rp By rp.Left_cm Into Group Order By Left_cm).ToDictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.RafterPoint))(Function(rp) rp.Left_cm, Function(rp) rp.Group.ToList)
 
             'anzahl bfp > Anzahl_Schnittpunkte -> selektiere die "mittigen" bfp nach Verteilung der Schienen 
             'anzahl bfp < Anzahl_Schnittpunkte -> selektiere alle bfp 

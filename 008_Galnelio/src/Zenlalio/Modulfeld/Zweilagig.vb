@@ -138,7 +138,7 @@ Partial Public Class Zweilagig
     End Function
     Public Overrides Sub schienenVerlaengern(p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, p_Richtung As Richtung)
 
-        Dim mf As ModulField
+        Dim mf As Galnelio.Dachzeichnung.Controls.ModulField
         Dim isTemplateModul As Boolean
         Dim listPvmsRechts As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim listPvmsLinks As List(Of Galnelio.Dachzeichnung.Controls.PVModul)

@@ -265,7 +265,7 @@ Namespace elmenia.Modulfeld
 						  skalierungsFaktor,
 						  RoofElemente,
 						  schienenrichtung_quer,
-						  enumArtDerSchiene.montage))
+						  enumArtDerSchiene.Montageschiene))
 				Next
 			Else
 				Dim seitlicherModulAbstandX As New List(Of Double)
@@ -306,7 +306,7 @@ Namespace elmenia.Modulfeld
 						  skalierungsFaktor,
 						  RoofElemente,
 						  schienenrichtung_quer,
-						  enumArtDerSchiene.montage))
+						  enumArtDerSchiene.Montageschiene))
 				Next
 			End If
 

@@ -73,7 +73,7 @@ Namespace welvinex.Modulfeld
 		''' Exits without change if a module with the same SortNr is already listed for this
 		''' direction. The match is by SortNr, not by object.
 		''' </summary>
-		Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Controls.PVModul, ByVal p_Richtung As Typ.Richtung)
+		Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
 			Dim fehler As Boolean = False
 
 			'> schon in diese Richtung verlängert?
