@@ -9,7 +9,7 @@ Partial Class RafterPoint
         End Sub
 
         ''' <summary>A roof hook at p_Position_cm; p_Size is its drawn width.</summary>
-        Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_ID As Integer, ByVal p_Size As Integer)
+        Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, Optional ByVal p_ID As Integer = -1, Optional ByVal p_Size As Integer = 10)
             MyBase.New()
             Me.parentRoofElemente = p_Parent
             Me.ID = p_ID

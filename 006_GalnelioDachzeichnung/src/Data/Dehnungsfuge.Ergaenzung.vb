@@ -2,6 +2,21 @@ Namespace Data
 
 Partial Class Dehnungsfuge
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Fuge in X und/oder Y: Breite und Abstand, nach dem sie beginnt, je in mm (wie die Gestelle sie vorgeben, z. B. 50 mm nach 12000 mm).
+    ''' </summary>
+    Public Sub New(ByVal p_istXAktiv As Boolean, ByVal p_istYAktiv As Boolean, ByVal p_xBreite_mm As Decimal, ByVal p_yBreite_mm As Decimal, ByVal p_XAbstandBeginnNach_mm As Decimal, ByVal p_YAbstandBeginnNach_mm As Decimal)
+        istXAktiv = p_istXAktiv
+        istYAktiv = p_istYAktiv
+        xBreite_mm = p_xBreite_mm
+        yBreite_mm = p_yBreite_mm
+        XAbstandBeginnNach_mm = p_XAbstandBeginnNach_mm
+        YAbstandBeginnNach_mm = p_YAbstandBeginnNach_mm
+    End Sub
+
     ''' <summary>
     ''' All values are Boolean or Decimal, so the copy shares no state with the original.
     ''' </summary>
