@@ -169,7 +169,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
             ' The spans collected at each x-position are turned into rails, and every created rail
             ' starts out selected.
             Dim strecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(de.Value)
-            For Each str In strecken
+            For Each str As Galnelio.Dachzeichnung.Strecke In strecken
                 ' Millimetres are divided by 10 and metres multiplied by 100, so position and size
                 ' reach the rail in the same unit.
                 Dim loc As New PointF(de.Key / 10, str.Start / 10)
@@ -229,7 +229,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
 
         For Each de In _tmp
             Dim strecken As List(Of Galnelio.Dachzeichnung.Strecke) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(de.Value)
-            For Each str In strecken
+            For Each str As Galnelio.Dachzeichnung.Strecke In strecken
                 Dim loc As New PointF(str.Start / 10, de.Key / 10)
                 Dim size As New SizeF(str.Laenge / 10, SchienenbreiteEindimensional_m * 100)
                 Dim r As New Rail(loc, skalierungsFaktor, RoofElemente, size, New List(Of Integer), enumArtDerSchiene.Modulklemmschiene)

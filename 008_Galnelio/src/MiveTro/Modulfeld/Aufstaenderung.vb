@@ -10,7 +10,7 @@ Namespace MiveTro.Modulfeld
 ''' and connector counts.
 ''' </summary>
 Public Class Aufstaenderung
-    Inherits Gestellsystem.StatischesModulfeld
+    Inherits PVscout.Gestellsystem.StatischesModulfeld
 
 #Region "Member"
     Private m_Schienen As List(Of Dachzeichnung.Controls.Rail)
@@ -112,11 +112,11 @@ Public Class Aufstaenderung
         End Set
     End Property
 
-    Public ReadOnly Property Gestellsystem As Gestellsystem.MiveTro.Aufstaenderung
+    Public ReadOnly Property Gestellsystem As PVscout.Gestellsystem.MiveTro.Aufstaenderung
         Get
             ' The drawing must hold a MiveTro rack system, or the cast throws
             ' InvalidCastException.
-            Return CType(Me.DatenZeichnung.Gestellsystem, Gestellsystem.MiveTro.Aufstaenderung)
+            Return CType(Me.DatenZeichnung.Gestellsystem, PVscout.Gestellsystem.MiveTro.Aufstaenderung)
         End Get
 
     End Property

@@ -82,25 +82,25 @@ Namespace Zenlalio.Modulfeld
         ''' 1. Columns are keyed by left edge in mm, so equal X values share one list and read out
         ''' in ascending X. The dictionary is rebuilt on every read.
         ''' </summary>
-        Protected ReadOnly Property ZusammenhaengendePvGeneratorEinheitenVonLinks As SortedDictionary(Of Double, List(Of Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
+        Protected ReadOnly Property ZusammenhaengendePvGeneratorEinheitenVonLinks As SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
             Get
 
-                Dim ergebnisVonLinks As New SortedDictionary(Of Double, List(Of Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
+                Dim ergebnisVonLinks As New SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
 
-                Dim listeZuStartGeneratorEinheiten As New List(Of Gestellsystem.Zenlalio.GeneratorEinheitControl)
+                Dim listeZuStartGeneratorEinheiten As New List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
                 For Each modul In PVGeneratorEinheiten
                     ' A unit that is not a GeneratorEinheitControl makes DirectCast throw
                     ' InvalidCastException.
-                    If Not DirectCast(modul, Gestellsystem.Zenlalio.GeneratorEinheitControl).hatOberenNachbar OrElse DirectCast(modul, Gestellsystem.Zenlalio.GeneratorEinheitControl).StatusAbstandOben > 1 Then
-                        listeZuStartGeneratorEinheiten.Add(DirectCast(modul, Gestellsystem.Zenlalio.GeneratorEinheitControl))
+                    If Not DirectCast(modul, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl).hatOberenNachbar OrElse DirectCast(modul, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl).StatusAbstandOben > 1 Then
+                        listeZuStartGeneratorEinheiten.Add(DirectCast(modul, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl))
                     End If
                 Next
 
 
                 For Each startModul In listeZuStartGeneratorEinheiten
-                    Dim spalteStart As New Gestellsystem.Zenlalio.GeneratorEinheitSpalte(startModul)
+                    Dim spalteStart As New PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte(startModul)
                     If Not ergebnisVonLinks.ContainsKey(spalteStart.X_Links_mm) Then
-                        ergebnisVonLinks.Add(spalteStart.X_Links_mm, New List(Of Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
+                        ergebnisVonLinks.Add(spalteStart.X_Links_mm, New List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitSpalte))
                     End If
                     ergebnisVonLinks(spalteStart.X_Links_mm).Add(spalteStart)
                 Next
@@ -112,10 +112,10 @@ Namespace Zenlalio.Modulfeld
         ''' Rows mirror the columns: a unit starts a row when it has no left neighbour or its
         ''' StatusAbstandLinks exceeds 1. Rows are keyed by Y_Oben_mm in ascending key order.
         ''' </summary>
-        Protected ReadOnly Property ZusammenhaengendePvGeneratorEinheitenReihenVonOben As SortedDictionary(Of Double, List(Of Gestellsystem.Zenlalio.GeneratorEinheitReihe))
+        Protected ReadOnly Property ZusammenhaengendePvGeneratorEinheitenReihenVonOben As SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitReihe))
             Get
 
-                Dim ergebnisReihenVonOben As New SortedDictionary(Of Double, List(Of Gestellsystem.Zenlalio.GeneratorEinheitReihe))
+                Dim ergebnisReihenVonOben As New SortedDictionary(Of Double, List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitReihe))
 
                 Dim listeZuStartGeneratorEinheiten As New List(Of IGeneratorEinheit)
                 ' The typed loop variable casts each unit, so a unit of another type throws
@@ -127,10 +127,10 @@ Namespace Zenlalio.Modulfeld
                 Next
 
 
-                For Each startModul As Gestellsystem.Zenlalio.GeneratorEinheitControl In listeZuStartGeneratorEinheiten
-                    Dim spalteStart As New Gestellsystem.Zenlalio.GeneratorEinheitReihe(startModul)
+                For Each startModul As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl In listeZuStartGeneratorEinheiten
+                    Dim spalteStart As New PVscout.Gestellsystem.Zenlalio.GeneratorEinheitReihe(startModul)
                     If Not ergebnisReihenVonOben.ContainsKey(spalteStart.Y_Oben_mm) Then
-                        ergebnisReihenVonOben.Add(spalteStart.Y_Oben_mm, New List(Of Gestellsystem.Zenlalio.GeneratorEinheitReihe))
+                        ergebnisReihenVonOben.Add(spalteStart.Y_Oben_mm, New List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitReihe))
                     End If
                     ergebnisReihenVonOben(spalteStart.Y_Oben_mm).Add(spalteStart)
                 Next
@@ -154,7 +154,7 @@ Namespace Zenlalio.Modulfeld
         End Property
 
         'Guts 2192, Query "Uebersicht Bereiche"
-        Private Property UebersichtBereiche As Dictionary(Of Point, Tuple(Of Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich, Integer))
+        Private Property UebersichtBereiche As Dictionary(Of Point, Tuple(Of PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich, Integer))
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
@@ -186,15 +186,15 @@ Namespace Zenlalio.Modulfeld
                 End If
             Next
 
-            Dim ersteGeneratorEinheit As Gestellsystem.Zenlalio.GeneratorEinheitControl = Nothing
-            Dim generatorEinheiten As New List(Of Gestellsystem.Zenlalio.GeneratorEinheitControl)
+            Dim ersteGeneratorEinheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl = Nothing
+            Dim generatorEinheiten As New List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
             ' Each generator unit is collected once, in order of its first module. The cast throws
             ' if a unit is not a GeneratorEinheitControl.
             For Each modul In p_ListeModule
-                If Not generatorEinheiten.Contains(DirectCast(modul.PvGeneratorEinheit, Gestellsystem.Zenlalio.GeneratorEinheitControl)) Then
-                    generatorEinheiten.Add(DirectCast(modul.PvGeneratorEinheit, Gestellsystem.Zenlalio.GeneratorEinheitControl))
+                If Not generatorEinheiten.Contains(DirectCast(modul.PvGeneratorEinheit, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)) Then
+                    generatorEinheiten.Add(DirectCast(modul.PvGeneratorEinheit, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl))
                     If ersteGeneratorEinheit Is Nothing Then
-                        ersteGeneratorEinheit = DirectCast(modul.PvGeneratorEinheit, Gestellsystem.Zenlalio.GeneratorEinheitControl)
+                        ersteGeneratorEinheit = DirectCast(modul.PvGeneratorEinheit, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
                     End If
                 End If
             Next
@@ -205,7 +205,7 @@ Namespace Zenlalio.Modulfeld
             Dim grenzeVertikal_mm As Double = 5000
             ' The cast to ICollection always succeeds because List implements it. The result is
             ' copied into a new list.
-            Dim modulFelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(DirectCast(generatorEinheiten, ICollection(Of Gestellsystem.Zenlalio.GeneratorEinheitControl)), p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, grenzeHorizontal_mm, grenzeVertikal_mm))
+            Dim modulFelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(DirectCast(generatorEinheiten, ICollection(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)), p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, grenzeHorizontal_mm, grenzeVertikal_mm))
             Return modulFelder
         End Function
 

@@ -199,7 +199,7 @@ Namespace Zenlalio.Modulfeld
                 For Each Stre In Strecken
 
                     Dim Strecken_In_Relation_DK As New List(Of Strecke)
-                    For Each Str In Stre.Value
+                    For Each Str As Galnelio.Dachzeichnung.Strecke In Stre.Value
                         ' New Strecke objects are built so that the segments stored in Strecken
                         ' are left unchanged.
                         Strecken_In_Relation_DK.Add(New Strecke(Str.Start * 10, Str.Ende * 10))
@@ -355,7 +355,7 @@ Namespace Zenlalio.Modulfeld
                 For Each Stre In Strecken_Dk
 
                     Dim Strecken_In_Relation_DK As New List(Of Strecke)
-                    For Each Str In Stre.Value
+                    For Each Str As Galnelio.Dachzeichnung.Strecke In Stre.Value
                         Strecken_In_Relation_DK.Add(New Strecke(Str.Start * 10, Str.Ende * 10))
                     Next
 
