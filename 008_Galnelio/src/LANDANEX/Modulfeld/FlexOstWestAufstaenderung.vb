@@ -202,8 +202,8 @@ Namespace LANDANEX.Modulfeld
             ' field again.
             r_roofElemente.ListeSchienen.AddRange(Me.Schienen)
 
-            r_bedarfsListe.AnzahlEndklemmen += Me.anzEndklemmen
-            r_bedarfsListe.AnzahlMittelklemmen += Me.anzMittelKlemmen
+            r_bedarfsListe.AnzahlEndklemmen_St += Me.anzEndklemmen
+            r_bedarfsListe.AnzahlMittelklemmen_St += Me.anzMittelKlemmen
             ' End clamps always come in multiples of four and middle clamps in multiples of two,
             ' so the sum is even and the halving is exact. Example: one column of 5 modules gives
             ' 4 + 8 = 12 clamps, or 6 pairs.

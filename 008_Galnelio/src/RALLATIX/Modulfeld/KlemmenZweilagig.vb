@@ -144,7 +144,7 @@ Namespace RALLATIX.Modulfeld
             End If
 
             ' This uses the first roof construction, so DachKonstruktionen must not be empty here.
-            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, Hochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
+            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
 
             'verlängerte Module sind nicht mehr fehlerhaft
             For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
@@ -170,7 +170,7 @@ Namespace RALLATIX.Modulfeld
             ' Module size is in metres: the length in portrait, the width otherwise. For example,
             ' 1650 mm becomes 1.65. All inputs are passed to the load calculation as Decimal.
             modulmass = CDbl(ModulTyp.Abmessungen.Laenge / 1000)
-            If Not Hochkant Then
+            If Not ModulausrichtungHochkant Then
                 modulmass = CDbl(ModulTyp.Abmessungen.Breite / 1000)
             End If
             schneelast = CDbl(DatenZeichnung.Schneelast)
@@ -183,7 +183,7 @@ Namespace RALLATIX.Modulfeld
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
             'Modulfelder erzeugen-----------------------------------------------------------
-            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, Hochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, columnName)
+            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, columnName)
 
         End Sub
 

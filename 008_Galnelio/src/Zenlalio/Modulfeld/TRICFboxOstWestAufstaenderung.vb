@@ -237,7 +237,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             l_GEC = TryCast(l_Generatoreinheit, GeneratorEinheitControl)
             If l_GEC IsNot Nothing Then
                 ' Both dimensions are divided by 100 before use, e.g. 1650 becomes 16.5.
-                setzeGenerarorEinheitStuetzen(l_GEC, CDbl(Gestellsystem.Laenge(Hochkant) / 100D), CDbl(Gestellsystem.Breite(Hochkant) / 100D))
+                setzeGenerarorEinheitStuetzen(l_GEC, CDbl(Gestellsystem.Laenge(ModulausrichtungHochkant) / 100D), CDbl(Gestellsystem.Breite(ModulausrichtungHochkant) / 100D))
             End If
         Next
 

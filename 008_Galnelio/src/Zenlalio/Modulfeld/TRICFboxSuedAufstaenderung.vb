@@ -250,8 +250,8 @@ Namespace Zenlalio.Modulfeld
             r_roofElemente.ListeSchienen.AddRange(Me.Schienen)
             ' Each count is added to the totals already in the list, so several fields can feed
             ' one bill of materials.
-            r_bedarfsListe.AnzahlEndklemmen = Me.anzahlEndklemmen + r_bedarfsListe.AnzahlEndklemmen
-            r_bedarfsListe.AnzahlMittelklemmen = Me.anzahlMittelklemmen + r_bedarfsListe.AnzahlMittelklemmen
+            r_bedarfsListe.AnzahlEndklemmen_St = Me.anzahlEndklemmen + r_bedarfsListe.AnzahlEndklemmen_St
+            r_bedarfsListe.AnzahlMittelklemmen_St = Me.anzahlMittelklemmen + r_bedarfsListe.AnzahlMittelklemmen_St
             r_bedarfsListe.AnzahlRueckwaende = Me.anzahlRueckwand + r_bedarfsListe.AnzahlRueckwaende
             r_bedarfsListe.AnzahlStuetzen = Me.anzahlStuetzen + r_bedarfsListe.AnzahlStuetzen
             ' Only modules outside the edge zones count toward this total.

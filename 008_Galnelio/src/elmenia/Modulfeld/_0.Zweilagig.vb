@@ -76,7 +76,7 @@ Partial Public Class Zweilagig
 
     Public ReadOnly Property HakenProQm() As Double
         Get
-            Return Ermittel_Anzahl_der_Befestigungspunkte_theoretisch()
+            Return getHakenProQmTheoretisch()
         End Get
     End Property
 
@@ -90,7 +90,7 @@ Partial Public Class Zweilagig
                                                                                    GrundSchienen, _
                                                                                    ModultraegerSchienen, _
                                                                                    Roofelemente.GesamteDachkonstruktionAufDach, _
-                                                                                   Hochkant, _
+                                                                                   ModulausrichtungHochkant, _
                                                                                    AnzahlKonsoleProSpalte, _
                                                                                    DachKonstruktionen(0).Dehnungsfuge, _
                                                                                    Einstellungen.Aufstemmwinkel, _
@@ -119,7 +119,7 @@ Partial Public Class Zweilagig
         ' Module size comes in millimetres and is converted to metres, e.g. 1650 becomes 1.65.
         ' Portrait uses the length, landscape the width.
         modulMass = CDbl(AktuellesModul.Abmessungen.Laenge / 1000)
-        If Not Hochkant Then
+        If Not ModulausrichtungHochkant Then
             modulMass = CDbl(AktuellesModul.Abmessungen.Breite / 1000)
         End If
 
@@ -232,7 +232,7 @@ Partial Public Class Zweilagig
 
         ' The rails are corrected before the fixing points are rebuilt, so the points follow the
         ' extended rails.
-        GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, Hochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
+        GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
         For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In neueModule
             pv.CanSetPvmsItemsNow = False
@@ -281,7 +281,7 @@ Partial Public Class Zweilagig
                               Einstellungen.Aufstemmwinkel, _
                               VorhandeneModuleTxt, _
                               Roofelemente, _
-                              Hochkant, _
+                              ModulausrichtungHochkant, _
                               Einstellungen.Raster, _
                               Me.Konsolenausrichtung)
 
