@@ -12,4 +12,14 @@ Public Enum ArtDerVerblechung
     FirstBlechRechts
     Firstbeginn_Links
     Firstbeginn_Rechts
+    Firstblech
+    Seitenblech
+    Deckleste
+    AnschlussblechOben
+    AnschlussblechObenLinks
+    AnschlussblechObenRechts
+    EckblechObenLinks
+    AblaufanschlageckeLinks
+    AblaufanschlageckeRechts
+    AblaufblechUntendrunter
 End Enum

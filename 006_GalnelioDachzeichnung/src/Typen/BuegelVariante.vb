@@ -10,4 +10,12 @@ Public Enum BuegelVariante
     Profilblech
     Sandwichelement
     Trapezblech
+    Normal
+    Steg
+    Doppelsteg
+    HorizontalUndVertikal
+    eine
+    doppelt
+    linkeSchraube
+    rechteSchraube
 End Enum

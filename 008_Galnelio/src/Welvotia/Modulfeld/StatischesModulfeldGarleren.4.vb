@@ -8,8 +8,6 @@ Namespace Welvotia.Modulfeld
 Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsystem.StatischesModulfeld
 
 
-    Public Property Querlattungen As List(Of Dachkonstruktion)
-
 
     Private Sub setzeBuegel()
 

@@ -49,7 +49,7 @@ Namespace Welvotia.Modulfeld
         End Sub
 
 
-        Private Sub erzeugeTaufschuerze()
+        Private Sub erzeugeTraufschuerze()
             'Taufschuerze
             For Each l_Reihe As Controls.ModulReihe In getListeUntereReihen_mm()
                 Dim l_UntereKanten As List(Of Strecke) = l_Reihe.UntereKanten
@@ -57,7 +57,7 @@ Namespace Welvotia.Modulfeld
                     ' Each apron reaches 250 past both ends of the lower edge and uses the same
                     ' /10 scale as the _mm row position. An edge from 1000 to 3000 gives X 75 and
                     ' width 250. The height Verblechungshoehe is used unscaled.
-                    Me.Verblechung.Add(getVerblechung(New PointF(CSng(Links(l_Kante) - 250) / 10, CSng(l_Reihe.FirstUnten_mm) / 10), New SizeF(CSng(Laenge(l_Kante) + 500) / 10, CSng(Me.Verblechungshoehe)), ArtDerVerblechung.Taufschuerze, New List(Of Integer)))
+                    Me.Verblechung.Add(getVerblechung(New PointF(CSng(Links(l_Kante) - 250) / 10, CSng(l_Reihe.FirstUnten_mm) / 10), New SizeF(CSng(Laenge(l_Kante) + 500) / 10, CSng(Me.Verblechungshoehe)), ArtDerVerblechung.Traufschuerze, New List(Of Integer)))
                 Next
             Next
         End Sub

@@ -42,7 +42,7 @@ Namespace Welvotia.Modulfeld
 				Return
 			End If
 
-			erzeugeQuerlattungen()
+			erzeugeQuerlattung()
 
 			' Upper brackets and all flashing sheets exist only in the flashing variant.
 			If Ausfuehrung.MitVerblechung Then
