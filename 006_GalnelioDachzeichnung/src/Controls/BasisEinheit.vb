@@ -41,7 +41,7 @@ Namespace Controls
             End Get
         End Property
 
-        Public ReadOnly Property Bottom_cm As Single
+        Public ReadOnly Property Bottom_cm As Single Implements IGeneratorEinheit.Bottom_cm
             Get
                 ' Starts at the lowest value so the first module always sets it; with no modules,
                 ' Single.MinValue is returned unchanged.

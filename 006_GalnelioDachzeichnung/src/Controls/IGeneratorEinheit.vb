@@ -9,6 +9,7 @@ Namespace Controls
         ReadOnly Property Left_cm As Single
         ReadOnly Property Right_cm As Single
         ReadOnly Property Top_cm As Single
+        ReadOnly Property Bottom_cm As Single
         ReadOnly Property Height_cm As Single
         ReadOnly Property Width_cm As Single
         ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()

@@ -78,9 +78,9 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' <summary>
     ''' Sammelt alle Generatoreinheiten
     ''' </summary>
-    Public ReadOnly Property PVGeneratorEinheiten As List(Of IGeneratorEinheit)
+    Public ReadOnly Property PVGeneratorEinheiten As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
         Get
-            Dim l_generatorEinheiten As New List(Of IGeneratorEinheit)
+            Dim l_generatorEinheiten As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             For Each l_Modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 ' Each generator unit is listed once, in the order its first module appears in
                 ' PvModule.
@@ -162,12 +162,12 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             Dim l_ret As New SortedDictionary(Of Double, List(Of GeneratorEinheitReihe))
 
             ' die Generatoreinheiten in eine Reihe (GeneratorEinheitReihe) wandeln,
-            Dim l_PvGEDieAnfangsReihenSind As New List(Of IGeneratorEinheit)
+            Dim l_PvGEDieAnfangsReihenSind As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             For Each l_GE As GeneratorEinheitControl In PVGeneratorEinheiten
 
                 'finde alle Generatoreineinheiten, die links nicht direkt beginnen
                 If Not l_GE.hatLinkenNachbar OrElse l_GE.StatusAbstandLinks > EinrueckstandLinks.Bündig Then
-                    l_PvGEDieAnfangsReihenSind.Add(CType(CObj(l_GE), IGeneratorEinheit))
+                    l_PvGEDieAnfangsReihenSind.Add(CType(CObj(l_GE), Galnelio.Dachzeichnung.Controls.IGeneratorEinheit))
                 End If
             Next
 
@@ -232,7 +232,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Stützen setzen
-        For Each l_Generatoreinheit As IGeneratorEinheit In PVGeneratorEinheiten
+        For Each l_Generatoreinheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit In PVGeneratorEinheiten
             Dim l_GEC As GeneratorEinheitControl
             l_GEC = TryCast(l_Generatoreinheit, GeneratorEinheitControl)
             If l_GEC IsNot Nothing Then
