@@ -118,7 +118,7 @@ Namespace RALLATIX.Modulfeld
             'zugehörige Reihe laden
             modulReiheKlemme = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             modulReiheModul = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
-            DirectCast(Hauptfeld, RoofElemente).setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, modulReiheModul, modulReiheKlemme)
+            DirectCast(RoofElemente, RoofElemente).setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, modulReiheModul, modulReiheKlemme)
 
             'Module der Reihe sammeln, die verlängert werden müssen
             listeVerlaengern = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
@@ -136,15 +136,15 @@ Namespace RALLATIX.Modulfeld
             ' throws, _ModulFeld stays Nothing and is passed on as Nothing.
             If listeVerlaengern IsNot Nothing AndAlso listeVerlaengern.Count > 0 Then
                 Dim indexModulFeld As Integer = -1
-                indexModulFeld = Hauptfeld.getModulFeldIndex(listeVerlaengern(0).ID)
+                indexModulFeld = RoofElemente.getModulFeldIndex(listeVerlaengern(0).ID)
                 Try
-                    _ModulFeld = DirectCast(Hauptfeld, RoofElemente).ListeModulFelder(indexModulFeld)
+                    _ModulFeld = DirectCast(RoofElemente, RoofElemente).ListeModulFelder(indexModulFeld)
                 Catch ex As Exception
                 End Try
             End If
 
             ' This uses the first roof construction, so DachKonstruktionen must not be empty here.
-            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
+            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
 
             'verlängerte Module sind nicht mehr fehlerhaft
             For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
@@ -183,7 +183,7 @@ Namespace RALLATIX.Modulfeld
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
             'Modulfelder erzeugen-----------------------------------------------------------
-            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Hauptfeld, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, Hauptfeld, columnName)
+            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, RoofElemente, columnName)
 
         End Sub
 
