@@ -91,7 +91,7 @@ Namespace Zenlalio.Modulfeld
                 Dim ModulReihe As ModulReihe
                 Dim ModulSpalte As ModulSpalte
 
-                If Querrichtung Then
+                If Gestellsystem.Querrichtung Then
                     For Each Reihe As List(Of ModulReihe) In ModulReihenVonOben.Values
                         For Each ModulReihe In Reihe
                             ' A row of n modules has n-1 joints, each needing one clamp on each of
@@ -164,12 +164,12 @@ Namespace Zenlalio.Modulfeld
                 End If
 
                 'Für geschraubte Mittelklemme
-                If Querrichtung AndAlso istAngeschraubt Then
+                If Gestellsystem.Querrichtung AndAlso istAngeschraubt Then
                     For Each Modul As PVModul In PvModule
                         If Modul.istEndmodulFuerAnzahlModulHalter Then Continue For
                         Anzahl += 1
                     Next
-                ElseIf Not Querrichtung AndAlso Not istAngeschraubt Then
+                ElseIf Not Gestellsystem.Querrichtung AndAlso Not istAngeschraubt Then
                     For Each Modul As PVModul In PvModule
                         If Modul.istEndmodulFuerAnzahlModulHalter Then Continue For
                         Anzahl += 1
