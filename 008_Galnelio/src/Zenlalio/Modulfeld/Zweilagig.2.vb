@@ -265,7 +265,7 @@ Namespace Zenlalio.Modulfeld
                 For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
                     ' All segments at one position are passed together, so rails are split at the
                     ' configured expansion joint as one line.
-                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
+                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer, Galnelio.Dachzeichnung.enumArtDerSchiene.Montageschiene))
                 Next
             Else
                 '================================================ Schiene in Hochrichtung================================================
@@ -302,7 +302,7 @@ Namespace Zenlalio.Modulfeld
                 Next
                 '!!!!!!!!!!!!!!!!!! Elementreihen zusammenfügen
                 For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
-                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
+                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer, Galnelio.Dachzeichnung.enumArtDerSchiene.Montageschiene))
                 Next
             End If
         End Sub
