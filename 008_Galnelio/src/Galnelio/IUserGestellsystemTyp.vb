@@ -11,9 +11,9 @@ Namespace Galnelio
 
         ReadOnly Property MainControl As Galnelio.UserControl
 
-        Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem
+        Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As Global.PVscout.Dachzeichnung.BaseGestellsystem
 
-        Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung)
+        Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As Global.PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung)
 
         Sub initAnstellwinkel(ByVal p_Winkel As Integer)
 

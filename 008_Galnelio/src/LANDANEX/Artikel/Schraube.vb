@@ -1,6 +1,6 @@
 Namespace LANDANEX.Artikel
 Public Class Schraube
-    Inherits Galnelio.Artikel.Artikel
+    Inherits Artikel
 
     Public Enum EnumSchraubenTyp
         Unbekannt = 0

@@ -1,6 +1,6 @@
 Namespace LANDANEX.Artikel
 Public Class Unterkonstruktion
-    Inherits Galnelio.Artikel.Artikel
+    Inherits Artikel
 
 #Region "xml"
     Public Overrides Sub ReadXml(ByVal p_Reader As System.Xml.XmlReader)

@@ -65,10 +65,10 @@ Module ModDatenbank
                 schraube1.ArtikelIstVerfuegbar = False
             End If
 
-            schraube1.Beschreibung1 = New Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
-            schraube1.Beschreibung2 = New Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
+            schraube1.Beschreibung1 = New Galnelio.Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
+            schraube1.Beschreibung2 = New Galnelio.Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
             schraube1.BestellNummer = schraube1.Artikelnummer
-            schraube1.Einheit = Typ.Unit.STUECK
+            schraube1.Einheit = Galnelio.Typ.Unit.STUECK
             schraube1.Hersteller = line(13)
             schraube1.IstEigenerArtikel = False
             schraube1.Verpackungseinheit = line(14)
@@ -105,7 +105,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Schrauben Is Nothing OrElse _Schrauben.Count = 0) Then
             _Schrauben = New List(Of Artikel.Schraube)
-            Helper.XML.Serialisation(Of List(Of Artikel.Schraube)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schrauben, , True)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Artikel.Schraube)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schrauben, , True)
             SetzeLive_HerstellerID(_Schrauben)
             If (PreiseUndVerfügbarkeitAktiv()) Then
                 SetzteVerfuegbarkeit(_Schrauben)
@@ -122,7 +122,7 @@ Module ModDatenbank
         ' The loop keeps going after a hit, so with duplicate article numbers the last match is
         ' returned. Nothing is returned when there is no match. An argument that is not a String
         ' throws on the DirectCast.
-        For Each schraube1 As Artikel.Schraube In From schraube1 In _Schrauben Where schraube1.Artikelnummer.Equals(DirectCast(p_ArtNum, String))
+        For Each schraube1 As Artikel.Schraube In From eintrag In _Schrauben Where eintrag.Artikelnummer.Equals(DirectCast(p_ArtNum, String))
             the_return = schraube1
         Next
         Return the_return
@@ -156,15 +156,15 @@ Module ModDatenbank
                 Else
                     dbIntern.ArtikelIstVerfuegbar = False
                 End If
-                dbIntern.Beschreibung1 = New Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
-                dbIntern.Beschreibung2 = New Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
+                dbIntern.Beschreibung1 = New Galnelio.Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
+                dbIntern.Beschreibung2 = New Galnelio.Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
                 dbIntern.BestellNummer = dbIntern.Artikelnummer
                 ' Any unit other than exactly "Stück" or "Meter" leaves Einheit at its default
                 ' value.
                 If (line(12) = "Stück") Then
-                    dbIntern.Einheit = Typ.Unit.STUECK
+                    dbIntern.Einheit = Galnelio.Typ.Unit.STUECK
                 ElseIf (line(12) = "Meter") Then
-                    dbIntern.Einheit = Typ.Unit.METER_DREI_NKST
+                    dbIntern.Einheit = Galnelio.Typ.Unit.METER_DREI_NKST
                 End If
                 dbIntern.Hersteller = line(13)
                 dbIntern.IstEigenerArtikel = False
@@ -191,7 +191,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Schienen Is Nothing OrElse _Schienen.Count = 0) Then
             _Schienen = New List(Of Artikel.Schiene)
-            Helper.XML.Serialisation(Of List(Of Artikel.Schiene)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schienen, , True)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Artikel.Schiene)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schienen, , True)
             SetzeLive_HerstellerID(_Schienen)
             If (PreiseUndVerfügbarkeitAktiv()) Then
                 SetzteVerfuegbarkeit(_Schienen)
@@ -207,7 +207,7 @@ Module ModDatenbank
         Dim the_return As Artikel.Schiene = Nothing
         ' Only available rails match, and the last matching entry wins. An unavailable rail with
         ' the same number returns Nothing.
-        For Each schiene1 As Artikel.Schiene In From schiene1 In _Schienen Where String.Equals(DirectCast(schiene1.Artikelnummer, String), DirectCast(p_Artikelnummer, String)) AndAlso schiene1.ArtikelIstVerfuegbar
+        For Each schiene1 As Artikel.Schiene In From eintrag In _Schienen Where String.Equals(DirectCast(eintrag.Artikelnummer, String), DirectCast(p_Artikelnummer, String)) AndAlso eintrag.ArtikelIstVerfuegbar
             the_return = schiene1
         Next
         Return the_return
@@ -257,7 +257,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Schienentyp Is Nothing OrElse _Schienentyp.Count = 0) Then
             _Schienentyp = New List(Of Typ.Schienentyp)
-            Helper.XML.Serialisation(Of List(Of Typ.Schienentyp)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schienentyp, , True)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Typ.Schienentyp)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schienentyp, , True)
             _Schienentyp = ErzeugeSchienenTypen()
         End If
 
@@ -282,22 +282,22 @@ Module ModDatenbank
         ' The rail types are built in code rather than read from a resource table. Each entry gets
         ' Nothing as its first constructor argument and 0 as its fourth.
         Dim result As New List(Of Typ.Schienentyp)
-        Dim s As New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Einlegeprofil}), New Datentypen.ArtikelText("Einlegeprofil", "Einlegeprofil", "Einlegeprofil", "Einlegeprofil" _
+        Dim s As New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Einlegeprofil}), New Galnelio.Datentypen.ArtikelText("Einlegeprofil", "Einlegeprofil", "Einlegeprofil", "Einlegeprofil" _
                                                       , "Einlegeprofil"), 0, "Einlegeprofil", "Einlegeprofil")
         result.Add(s)
-        s = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Modultraegerprofil}), New Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
+        s = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New Galnelio.Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
                                                       , "Modulträgerprofil"), 0, "Modulträgerprofil", "MTS-Flex 35/20")
         result.Add(s)
-        s = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Modultraegerprofil}), New Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
+        s = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New Galnelio.Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
                                                       , "Modulträgerprofil"), 0, "Modulträgerprofil", "MTS-Flex 50/30")
         result.Add(s)
-        s = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Modultraegerprofil}), New Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
+        s = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New Galnelio.Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
                                                       , "Modulträgerprofil"), 0, "Modulträgerprofil", "Z3F")
         result.Add(s)
-        s = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Modultraegerprofil}), New Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
+        s = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New Galnelio.Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
                                                       , "Modulträgerprofil"), 0, "Modulträgerprofil", "Z5F")
         result.Add(s)
-        s = New Typ.Schienentyp(Nothing, New List(Of Typ.Profilart)({Typ.Profilart.Modultraegerprofil}), New Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
+        s = New Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}), New Galnelio.Datentypen.ArtikelText("Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil", "Modulträgerprofil" _
                                                       , "Modulträgerprofil"), 0, "Modulträgerprofil", "S10")
         result.Add(s)
 
@@ -329,34 +329,34 @@ Module ModDatenbank
                 Else
                     dachbefestigung.ArtikelIstVerfuegbar = False
                 End If
-                dachbefestigung.Beschreibung1 = New Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
-                dachbefestigung.Beschreibung2 = New Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
+                dachbefestigung.Beschreibung1 = New Galnelio.Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
+                dachbefestigung.Beschreibung2 = New Galnelio.Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
                 dachbefestigung.BestellNummer = dachbefestigung.Artikelnummer
-                dachbefestigung.Einheit = Typ.Unit.STUECK
+                dachbefestigung.Einheit = Galnelio.Typ.Unit.STUECK
                 dachbefestigung.Hersteller = line(13)
                 dachbefestigung.IstEigenerArtikel = False
                 dachbefestigung.Verpackungseinheit = line(14)
                 dachbefestigung.UpdateDatum = CDate(line(15))
 
                 'Mehrere IDs der Dacheindeckungen sind nach einem Teilezeichen in der anschließenden Spalte gegeben.
-                dachbefestigung.GeeigneteDacheindeckungstypen = New List(Of Typ.Dacheindeckung)
+                dachbefestigung.GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)
                 ' The compatible roof coverings sit in one column, separated by '@'. Each name is
                 ' trimmed before matching. Unknown names are skipped without notice, and a name
                 ' that appears twice is added twice.
-                liste_dacheindeckung = line(16).Split("@"c)
+                liste_dacheindeckung = line(16).Split("@"c).ToList()
                 For i As Integer = 0 To liste_dacheindeckung.Count - 1
                     Select Case Trim(liste_dacheindeckung(i))
-                        Case "MoenchNonne" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.MOENCH_NONNE)
-                        Case "Biberschwanz" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.BIBERSCHWANZ)
-                        Case "Trapezblech" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.TRAPEZBLECH)
-                        Case "Blechfalz" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.BLECHFALZ)
-                        Case "Dachpfanne" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
+                        Case "MoenchNonne" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.MOENCH_NONNE)
+                        Case "Biberschwanz" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ)
+                        Case "Trapezblech" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.TRAPEZBLECH)
+                        Case "Blechfalz" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.BLECHFALZ)
+                        Case "Dachpfanne" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
                         ' Both spellings lead to the same roof covering type.
-                        Case "Flachdachpfanne Calzip Individual", "Calzip Individual" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.KALZIPDACH)
-                        Case "Welleternit" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.WELLETERNIT)
-                        Case "Schiefer" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Typ.Dacheindeckung.SCHIEFER)
-                        Case "Tegalit" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(CType(PVscout.Typ.Dacheindeckung.TEGALIT, Typ.Dacheindeckung))
-                        Case "Bitumen" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(CType(PVscout.Typ.Dacheindeckung.BITUMEN, Typ.Dacheindeckung))
+                        Case "Flachdachpfanne Calzip Individual", "Calzip Individual" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.KALZIPDACH)
+                        Case "Welleternit" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.WELLETERNIT)
+                        Case "Schiefer" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(Galnelio.Typ.Dacheindeckung.SCHIEFER)
+                        Case "Tegalit" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(CType(PVscout.Typ.Dacheindeckung.TEGALIT, Galnelio.Typ.Dacheindeckung))
+                        Case "Bitumen" : dachbefestigung.GeeigneteDacheindeckungstypen.Add(CType(PVscout.Typ.Dacheindeckung.BITUMEN, Galnelio.Typ.Dacheindeckung))
                     End Select
                 Next
                 ' Only the exact text "TRUE" marks the hook as a set.
@@ -379,7 +379,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Haken Is Nothing OrElse _Haken.Count = 0) Then
             _Haken = New List(Of Artikel.Haken)
-            Helper.XML.Serialisation(Of List(Of Artikel.Haken)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Haken, , True)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Artikel.Haken)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Haken, , True)
             SetzeLive_HerstellerID(_Haken)
             If (PreiseUndVerfügbarkeitAktiv()) Then
                 SetzteVerfuegbarkeit(_Haken)
@@ -424,10 +424,10 @@ Module ModDatenbank
             Else
                 dbIntern.ArtikelIstVerfuegbar = False
             End If
-            dbIntern.Beschreibung1 = New Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
-            dbIntern.Beschreibung2 = New Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
+            dbIntern.Beschreibung1 = New Galnelio.Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
+            dbIntern.Beschreibung2 = New Galnelio.Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
             dbIntern.BestellNummer = dbIntern.Artikelnummer
-            dbIntern.Einheit = Typ.Unit.STUECK
+            dbIntern.Einheit = Galnelio.Typ.Unit.STUECK
             dbIntern.Hersteller = line(13)
             dbIntern.IstEigenerArtikel = False
             dbIntern.Verpackungseinheit = line(14)
@@ -451,7 +451,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Unterkonstruktion Is Nothing OrElse _Unterkonstruktion.Count = 0) Then
             _Unterkonstruktion = New List(Of Artikel.Unterkonstruktion)
-            Helper.XML.Serialisation(Of List(Of Artikel.Unterkonstruktion)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Unterkonstruktion,, true)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Artikel.Unterkonstruktion)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Unterkonstruktion,, true)
             SetzeLive_HerstellerID(_Unterkonstruktion)
             If (PreiseUndVerfügbarkeitAktiv()) Then
                 SetzteVerfuegbarkeit(_Unterkonstruktion)
@@ -467,7 +467,7 @@ Module ModDatenbank
         GetDatabaseUnterkonstruktion()
         Dim the_return As Artikel.Unterkonstruktion = Nothing
         ' The last matching entry wins, and Nothing is returned if none matches.
-        For Each uk1 As Artikel.Unterkonstruktion In From uk1 In _Unterkonstruktion Where String.Equals(DirectCast(p_ArtikelNummer, String), uk1.Artikelnummer)
+        For Each uk1 As Artikel.Unterkonstruktion In From eintrag In _Unterkonstruktion Where String.Equals(DirectCast(p_ArtikelNummer, String), eintrag.Artikelnummer)
             the_return = uk1
         Next
         Return the_return
@@ -483,7 +483,7 @@ Module ModDatenbank
         'Test ob Datenbank bereits geladen wurde.
         If (_Klemmen Is Nothing OrElse _Klemmen.Count = 0) Then
             _Klemmen = New List(Of Artikel.Klemme)
-            Helper.XML.Serialisation(Of List(Of Artikel.Klemme)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Klemmen, , True)
+            Galnelio.Helper.XML.Serialisation(Of List(Of Artikel.Klemme)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Klemmen, , True)
             SetzeLive_HerstellerID(_Klemmen)
             If (PreiseUndVerfügbarkeitAktiv()) Then
                 SetzteVerfuegbarkeit(_Klemmen)
@@ -505,7 +505,7 @@ Module ModDatenbank
             If (allKlemmen IsNot Nothing) Then
                 ' Only available clamps are considered, and the first match is returned through
                 ' Copy(). A null article number returns Nothing without loading the catalogue.
-                For Each klemme1 As Artikel.Klemme In From klemme1 In allKlemmen Where klemme1.Artikelnummer = DirectCast(p_ArtikelNummer, String) AndAlso klemme1.ArtikelIstVerfuegbar
+                For Each klemme1 As Artikel.Klemme In From eintrag In allKlemmen Where eintrag.Artikelnummer = DirectCast(p_ArtikelNummer, String) AndAlso eintrag.ArtikelIstVerfuegbar
                     Return klemme1.Copy()
                 Next
             End If
@@ -518,7 +518,7 @@ Module ModDatenbank
     ''' Gibt die passende Klemme für Modulrahmen, Moduldicke und Klemmenart zurück
     ''' </summary>
     ''' <returns>Klemme oder Nothing</returns>
-    Public Function GetDatabaseKlemme(p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As Artikel.Klemme
+    Public Function GetDatabaseKlemme(p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As Artikel.Klemme
         Dim allKlemmen As List(Of Artikel.Klemme) = Nothing
         ' A null frame, or a thickness of zero or less, returns Nothing without loading the clamp
         ' catalogue.
@@ -528,7 +528,7 @@ Module ModDatenbank
                 ' Both thickness limits are inclusive. A clamp with a minimum of 30 and a maximum
                 ' of 40 fits modules of 30, 35 and 40 mm. The first match in catalogue order wins,
                 ' so where ranges overlap the earlier row decides.
-                For Each klemme1 As Artikel.Klemme In From klemme1 In allKlemmen Where klemme1.RahmenArt = DirectCast(p_PVModulrahmen, Typ.PVModulrahmen) AndAlso klemme1.MinModulDicke_mm <= p_PVModulDicke_mm AndAlso klemme1.MaxModulDicke_mm >= p_PVModulDicke_mm AndAlso klemme1.KlemmenArt.Equals(DirectCast(p_KlemmenArt, Typ.KlemmenArt))
+                For Each klemme1 As Artikel.Klemme In From eintrag In allKlemmen Where eintrag.RahmenArt = DirectCast(p_PVModulrahmen, Galnelio.Typ.PVModulrahmen) AndAlso eintrag.MinModulDicke_mm <= p_PVModulDicke_mm AndAlso eintrag.MaxModulDicke_mm >= p_PVModulDicke_mm AndAlso eintrag.KlemmenArt.Equals(DirectCast(p_KlemmenArt, Galnelio.Typ.KlemmenArt))
                     ' This returns the cached object itself rather than the result of Copy(), so
                     ' changes made by the caller show up in the cache.
                     Return klemme1
@@ -560,10 +560,10 @@ Module ModDatenbank
                 Else
                     dbIntern.ArtikelIstVerfuegbar = False
                 End If
-                dbIntern.Beschreibung1 = New Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
-                dbIntern.Beschreibung2 = New Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
+                dbIntern.Beschreibung1 = New Galnelio.Datentypen.ArtikelText(line(2), line(3), line(4), line(5), line(6))
+                dbIntern.Beschreibung2 = New Galnelio.Datentypen.ArtikelText(line(7), line(8), line(9), line(10), line(11))
                 dbIntern.BestellNummer = dbIntern.Artikelnummer
-                dbIntern.Einheit = Typ.Unit.STUECK
+                dbIntern.Einheit = Galnelio.Typ.Unit.STUECK
                 dbIntern.Hersteller = line(13)
                 dbIntern.IstEigenerArtikel = False
                 dbIntern.Verpackungseinheit = line(14)
@@ -577,11 +577,11 @@ Module ModDatenbank
                 ' Any clamp type other than exactly "Endklemme" or "Mittelklemme" becomes
                 ' UNBEKANNT, and such a clamp never matches a lookup for a specific clamp type.
                 If (line(18) = "Endklemme") Then
-                    dbIntern.KlemmenArt = Typ.KlemmenArt.ENDKLEMME
+                    dbIntern.KlemmenArt = Galnelio.Typ.KlemmenArt.ENDKLEMME
                 ElseIf (line(18) = "Mittelklemme") Then
-                    dbIntern.KlemmenArt = Typ.KlemmenArt.MITTELKLEMME
+                    dbIntern.KlemmenArt = Galnelio.Typ.KlemmenArt.MITTELKLEMME
                 Else
-                    dbIntern.KlemmenArt = Typ.KlemmenArt.UNBEKANNT
+                    dbIntern.KlemmenArt = Galnelio.Typ.KlemmenArt.UNBEKANNT
                 End If
                 dbIntern.MaxModulDicke_mm = line(19)
                 dbIntern.MinModulDicke_mm = line(20)
@@ -590,11 +590,11 @@ Module ModDatenbank
                 dbIntern.MitErdung = CBool(line(21))
                 ' A frame value other than exactly "Rahmen" or "Rahmenlos" becomes UNBEKANNT.
                 If (line(22) = "Rahmen") Then
-                    dbIntern.RahmenArt = Typ.PVModulrahmen.RAHMEN
+                    dbIntern.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN
                 ElseIf (line(22) = "Rahmenlos") Then
-                    dbIntern.RahmenArt = Typ.PVModulrahmen.RAHMENLOS
+                    dbIntern.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMENLOS
                 Else
-                    dbIntern.RahmenArt = Typ.PVModulrahmen.UNBEKANNT
+                    dbIntern.RahmenArt = Galnelio.Typ.PVModulrahmen.UNBEKANNT
                 End If
                 If (line(23) = "TRUE") Then
                     dbIntern.ArtikelSet = True
@@ -634,7 +634,7 @@ Module ModDatenbank
     ''' blocks until a line is read from the console.
     ''' </summary>
     Public Sub Testschienen()
-        For Each schienenTyp1 As Typ.Schienentyp In From schienenTyp1 In GetDatabase_Schienentyp() Where Not schienenTyp1.StatikWerteTabelle Is Nothing
+        For Each schienenTyp1 As Typ.Schienentyp In From eintrag In GetDatabase_Schienentyp() Where Not eintrag.StatikWerteTabelle Is Nothing
             System.Console.WriteLine(DirectCast(schienenTyp1.StatikWerteTabelle, Galnelio.Statik.StatikWerteTabelle).Werte.Count)
         Next
         System.Console.ReadLine()

@@ -12,7 +12,7 @@ Namespace Renvotro.Artikel
     ''' </remarks>
     <DebuggerDisplay("{KlemmenArt.toString()} aus {KlemmSystem.toString()} für {RahmenArt.toString()} von {MinModulDicke_mm} bis {MaxModulDicke_mm} mm Rahmen")>
     Public Class Klemme
-        Inherits Galnelio.Artikel.Artikel
+        Inherits Artikel
 
         Private m_MinModulDicke_mm As Double
         ''' <summary>
@@ -133,8 +133,8 @@ Namespace Renvotro.Artikel
                 Dim strNodeName As String = p_Reader.LocalName
                 p_Reader.ReadStartElement(strNodeName)
                 'die einzelnen Elemente aus dem XML-File lesen und die Membervariablen setzen
-                While Not (p_Reader.LocalName = strNodeName And p_Reader.NodeType = System.Xml.XmlNodeType.EndElement)
-                    If (p_Reader.NodeType = System.Xml.XmlNodeType.Element) Then
+                While Not (p_Reader.LocalName = strNodeName And p_Reader.NodeType = Global.System.Xml.XmlNodeType.EndElement)
+                    If (p_Reader.NodeType = Global.System.Xml.XmlNodeType.Element) Then
                         If (Not ReadXmlSelect(p_Reader)) Then
                             ' Elements that no case knows are read and discarded, so the loop
                             ' moves past them instead of stalling.
@@ -162,22 +162,22 @@ Namespace Renvotro.Artikel
                     Call Me.ReadXml(p_Reader)
                     Return True
                 Case Is = "MinModulDicke_mm"
-                    m_MinModulDicke_mm = System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
+                    m_MinModulDicke_mm = Global.System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
                     Return True
                 Case Is = "MaxModulDicke_mm"
-                    m_MaxModulDicke_mm = System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
+                    m_MaxModulDicke_mm = Global.System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
                     Return True
                 Case Is = "ArtikelSet"
-                    m_ArtikelSet = System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
+                    m_ArtikelSet = Global.System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
                     Return True
                 Case Is = "MitErdung"
-                    m_MitErdung = System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
+                    m_MitErdung = Global.System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
                     Return True
                 Case Is = "Eloxiert"
-                    m_Eloxiert = System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
+                    m_Eloxiert = Global.System.Xml.XmlConvert.ToBoolean(p_Reader.ReadElementString)
                     Return True
                 Case Is = "AbstandPVModule_mm"
-                    m_AbstandPVModule_mm = System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
+                    m_AbstandPVModule_mm = Global.System.Xml.XmlConvert.ToDouble(p_Reader.ReadElementString)
                     Return True
                 Case Is = "RahmenArt"
                     ' A new instance replaces any earlier frame type before it reads itself from
@@ -204,12 +204,12 @@ Namespace Renvotro.Artikel
 
             MyBase.WriteXml(p_Writer)
 
-            p_Writer.WriteElementString("MinModulDicke_mm", System.Xml.XmlConvert.ToString(m_MinModulDicke_mm))
-            p_Writer.WriteElementString("MaxModulDicke_mm", System.Xml.XmlConvert.ToString(m_MaxModulDicke_mm))
-            p_Writer.WriteElementString("MitErdung", System.Xml.XmlConvert.ToString(m_MitErdung))
-            p_Writer.WriteElementString("AbstandPVModule_mm", System.Xml.XmlConvert.ToString(m_AbstandPVModule_mm))
-            p_Writer.WriteElementString("Eloxiert", System.Xml.XmlConvert.ToString(m_Eloxiert))
-            p_Writer.WriteElementString("ArtikelSet", System.Xml.XmlConvert.ToString(m_ArtikelSet))
+            p_Writer.WriteElementString("MinModulDicke_mm", Global.System.Xml.XmlConvert.ToString(m_MinModulDicke_mm))
+            p_Writer.WriteElementString("MaxModulDicke_mm", Global.System.Xml.XmlConvert.ToString(m_MaxModulDicke_mm))
+            p_Writer.WriteElementString("MitErdung", Global.System.Xml.XmlConvert.ToString(m_MitErdung))
+            p_Writer.WriteElementString("AbstandPVModule_mm", Global.System.Xml.XmlConvert.ToString(m_AbstandPVModule_mm))
+            p_Writer.WriteElementString("Eloxiert", Global.System.Xml.XmlConvert.ToString(m_Eloxiert))
+            p_Writer.WriteElementString("ArtikelSet", Global.System.Xml.XmlConvert.ToString(m_ArtikelSet))
 
             ' With no frame type no element is written, so reading that XML into a new clamp
             ' leaves RahmenArt Nothing.

@@ -4,7 +4,7 @@ Namespace Renvotro.Artikel
 ''' Catalogue fastener. It adds only the screw type to the fields of the base article.
 ''' </summary>
 Public Class Schraube
-    Inherits Galnelio.Artikel.Artikel
+    Inherits Artikel
 
     Public Enum EnumSchraubenTyp As Integer
         Unbekannt = 0

@@ -7,7 +7,7 @@ Namespace Renvotro.Artikel
 ''' base article.
 ''' </summary>
 Public Class Unterkonstruktion
-    Inherits Galnelio.Artikel.Artikel
+    Inherits Artikel
 
     Public Overrides Sub ReadXml(ByVal p_Reader As System.Xml.XmlReader)
 
@@ -26,9 +26,9 @@ Public Class Unterkonstruktion
 
             ' Unrecognised child elements are skipped, and non-element nodes are stepped over. The
             ' method returns early if the input ends.
-            Do Until (p_Reader.LocalName = Name) And (p_Reader.NodeType = System.Xml.XmlNodeType.EndElement)
+            Do Until (p_Reader.LocalName = Name) And (p_Reader.NodeType = Global.System.Xml.XmlNodeType.EndElement)
 
-                If (p_Reader.NodeType = System.Xml.XmlNodeType.Element) Then
+                If (p_Reader.NodeType = Global.System.Xml.XmlNodeType.Element) Then
                     If (ReadXmlSelect(p_Reader)) Then
                     Else
                         p_Reader.ReadElementString()

@@ -248,19 +248,19 @@ Module ModDatenbank
     Public Function ErzeugeSchienenTypen() As List(Of Renvotro.Typ.Schienentyp)
         Dim st As Renvotro.Typ.Schienentyp
         Dim result As New List(Of Renvotro.Typ.Schienentyp)
-        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Renvotro.Typ.Profilart)(New Renvotro.Typ.Profilart() {Renvotro.Typ.Profilart.Basisprofil, Renvotro.Typ.Profilart.Modultraegerprofil}), _
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), _
                                        New Galnelio.Datentypen.ArtikelText("Chronos1", "Chronos1", "Chronos1", "Chronos1", "Chronos1"), _
                                        False, "Chronos1", "Chronos.svg")
         result.Add(st)
-        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Renvotro.Typ.Profilart)(New Renvotro.Typ.Profilart() {Renvotro.Typ.Profilart.Modultraegerprofil}), _
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil}), _
                                        New Galnelio.Datentypen.ArtikelText("Titan", "Titan", "Titan", "Titan", "Titan"), _
                                        False, "Titan", "Titan.svg")
         result.Add(st)
-        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Renvotro.Typ.Profilart)(New Renvotro.Typ.Profilart() {Renvotro.Typ.Profilart.Basisprofil, Renvotro.Typ.Profilart.Modultraegerprofil}), _
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), _
                                        New Galnelio.Datentypen.ArtikelText("Standard", "Standard", "Standard", "Standard", "Standard"), _
                                        False, "Standard", "StandardNeige.svg")
         result.Add(st)
-        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Renvotro.Typ.Profilart)(New Renvotro.Typ.Profilart() {Renvotro.Typ.Profilart.Basisprofil, Renvotro.Typ.Profilart.Modultraegerprofil}), _
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), _
                                        New Galnelio.Datentypen.ArtikelText("Triton", "Triton", "Triton", "Triton", "Triton"), _
                                        False, "Triton", "TritonNeige.svg")
         result.Add(st)
@@ -488,7 +488,7 @@ Module ModDatenbank
     ''' to 40 mm, and also one whose maximum is exactly 35. When several clamps fit, the first in
     ''' list order wins. Availability is not checked here.
     ''' </summary>
-    Public Function GetDatabaseKlemme(ByVal p_PVModulrahmen, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt) As Renvotro.Artikel.Klemme
+    Public Function GetDatabaseKlemme(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As Renvotro.Artikel.Klemme
         Dim PVModulrahmen As Galnelio.Typ.PVModulrahmen = CType(p_PVModulrahmen, Galnelio.Typ.PVModulrahmen)
         Dim KlemmenArt As Galnelio.Typ.KlemmenArt = CType(p_KlemmenArt, Galnelio.Typ.KlemmenArt)
         ' The thickness is compared as Double because the clamp limits are stored as Double.

@@ -289,7 +289,7 @@ Namespace Renvotro.Gestellsystem
                 reader.ReadEndElement()
             Catch ex As Exception
                 ' Hier können auch andere Typen von Exceptions gefangen werden.
-                Console.WriteLine(ex.Message & My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2180) & ex.StackTrace)
+                Console.WriteLine(ex.Message & r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2180) & ex.StackTrace)
             End Try
         End Sub
 
@@ -321,7 +321,7 @@ Namespace Renvotro.Gestellsystem
                         ' assembly-qualified name. Only Haken or a type derived from it is
                         ' accepted, and anything else throws InvalidCastException, which ends
                         ' ReadXml through its Catch.
-                        l_klemmenTypString = CStr(p_reader.GetAttribute(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228)))
+                        l_klemmenTypString = CStr(p_reader.GetAttribute(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228)))
                         l_Typ = Type.GetType(l_klemmenTypString)
                         If l_Typ Is Nothing OrElse Not GetType(Renvotro.Artikel.Haken).IsAssignableFrom(l_Typ) Then
                             Throw New InvalidCastException(l_klemmenTypString)
@@ -367,14 +367,14 @@ Namespace Renvotro.Gestellsystem
                         ' parsing. XmlConvert.ToDecimal accepts only the XML Schema decimal form
                         ' and throws on anything else.
                         l_tWert = CStr(p_reader.ReadElementString())
-                        Me.SchneelastAmBoden_kN_pro_m2 = Xml.XmlConvert.ToDecimal(l_tWert.Replace(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
+                        Me.SchneelastAmBoden_kN_pro_m2 = Xml.XmlConvert.ToDecimal(l_tWert.Replace(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
 
                     Case c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2
                         l_tWert = CStr(p_reader.ReadElementString())
-                        Me.Winddruck_kN_pro_m2 = Xml.XmlConvert.ToDecimal(l_tWert.Replace(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
+                        Me.Winddruck_kN_pro_m2 = Xml.XmlConvert.ToDecimal(l_tWert.Replace(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
 
                     Case c_XML_ELEMENT_NEIGUNG_GRAD
-                        Me.Dachneigung_Grad = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString().Replace(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
+                        Me.Dachneigung_Grad = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString().Replace(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2480), r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2486)))
 
                     Case c_XML_ELEMENT_HOLZSCHRAUBE
                         ' No type attribute is written for Holzschraube, so it is always restored
@@ -413,7 +413,7 @@ Namespace Renvotro.Gestellsystem
             If Me.Befestigungsmittel IsNot Nothing Then
 
                 writer.WriteStartElement(c_XML_ELEMENT_BEFESTIGUNGSMITTEL)
-                writer.WriteAttributeString(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Befestigungsmittel.GetType.AssemblyQualifiedName)
+                writer.WriteAttributeString(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Befestigungsmittel.GetType.AssemblyQualifiedName)
                 Me.Befestigungsmittel.WriteXml(writer)
                 writer.WriteEndElement()
 
@@ -421,14 +421,14 @@ Namespace Renvotro.Gestellsystem
 
             If Me.Modul IsNot Nothing Then
                 writer.WriteStartElement(c_XML_ELEMENT_MODUL)
-                writer.WriteAttributeString(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Modul.GetType.AssemblyQualifiedName)
+                writer.WriteAttributeString(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Modul.GetType.AssemblyQualifiedName)
                 Me.Modul.WriteXml(writer)
                 writer.WriteEndElement()
             End If
 
             If Me.Klemme IsNot Nothing Then
                 writer.WriteStartElement(c_XML_ELEMENT_KLEMME)
-                writer.WriteAttributeString(Galnelio.My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Klemme.GetType.AssemblyQualifiedName)
+                writer.WriteAttributeString(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Klemme.GetType.AssemblyQualifiedName)
                 Me.Klemme.WriteXml(writer)
                 writer.WriteEndElement()
             End If
@@ -634,7 +634,7 @@ Namespace Renvotro.Gestellsystem
 
                 If Befestigungsmittel.GeeigneteDacheindeckungstypen.Contains(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ) Then
                     ' wenn Biberschwanz, dann noch tafelniete dazu
-                    Dim l_Haken = Datenbank.ModDatenbank.GetDatabaseHaken(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361710))
+                    Dim l_Haken = Datenbank.ModDatenbank.GetDatabaseHaken(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361710))
                     ' If the database has no such article, the entry is left out without notice.
                     If l_Haken IsNot Nothing Then
                         l_RueckGabeList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(l_AnzahlHaken), 1, CType(l_Haken, Galnelio.Artikel.Artikel), l_Dachzeichnung.ID))
@@ -648,7 +648,7 @@ Namespace Renvotro.Gestellsystem
                         l_AnzahlSchrauben += l_Dachzeichnung.BedarfsListe.ListeGrundMontageSchienen.Count * 2
                         l_AnzahlSchrauben += l_Inventar.AnzahlDerSchnittpunkteDerSchienen * 2
 
-                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(484990))
+                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(484990))
                         If l_Artikel IsNot Nothing Then
                             l_RueckGabeList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(l_AnzahlHaken), 1, l_Artikel, l_Dachzeichnung.ID))
                         End If
@@ -656,12 +656,12 @@ Namespace Renvotro.Gestellsystem
                     Else
                         ' All other systems get two screw articles, each with a quantity equal to
                         ' the hook count. An article missing from the database is skipped.
-                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485010))
+                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485010))
                         If l_Artikel IsNot Nothing Then
                             l_RueckGabeList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(l_AnzahlHaken), 1, l_Artikel, l_Dachzeichnung.ID))
                         End If
 
-                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485030))
+                        l_Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485030))
                         If l_Artikel IsNot Nothing Then
                             l_RueckGabeList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(l_AnzahlHaken), 1, l_Artikel, l_Dachzeichnung.ID))
                         End If
@@ -710,7 +710,7 @@ Namespace Renvotro.Gestellsystem
                 l_UnterkonstruktionAllg = ""
                 ' A rail type that matches no case adds neither bars nor an Unterkonstruktion.
                 Select Case p_aktuellerSchienentyp
-                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162762)) ' SBS 1-lagig
+                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162762)) ' SBS 1-lagig
                         l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             ' Verpackungseinheit is divided by 1000. For example, 12200 gives
@@ -721,7 +721,7 @@ Namespace Renvotro.Gestellsystem
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
                                 ' kleinste Stangenlänge ermitteln
                                 Dim l_AnzahlStangen As Decimal = CDec(Math.Ceiling(l_AnzahlMeterProStange / 6.1))
-                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361392))
+                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361392))
                                 Dim l_AllerResteAddiert As Decimal = CDec(l_AnzahlMeterProStange - (l_AnzahlStangen * 6.1))
 
                                 If l_AnzahlStangen > 0 Then
@@ -739,15 +739,15 @@ Namespace Renvotro.Gestellsystem
                                 l_AnzahlBohrungenProUnterkonstruktion += l_Schienenposten.Anzahl * 2
                             End If
                         Next
-                        l_UnterkonstruktionAllg = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
-                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480406)) ' SBS Z-Lagig
+                        l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
+                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480406)) ' SBS Z-Lagig
                         l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim l_AnzahlMeterProStange As Decimal = l_Schienenposten.Verpackungseinheit / 1000
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
                                 ' kleinste Stangenlänge ermitteln
                                 Dim l_AnzahlStangen As Decimal = CDec(Math.Ceiling(l_AnzahlMeterProStange / 6.1))
-                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361440))
+                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361440))
                                 Dim l_AllerResteAddiert As Decimal = CDec(l_AnzahlMeterProStange - (l_AnzahlStangen * 6.1))
 
                                 If l_AnzahlStangen > 0 Then
@@ -761,15 +761,15 @@ Namespace Renvotro.Gestellsystem
                                 l_AnzahlBohrungenProUnterkonstruktion += l_Schienenposten.Anzahl * 2
                             End If
                         Next
-                        l_UnterkonstruktionAllg = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
-                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162802)) ' SBS Querschiene
+                        l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
+                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162802)) ' SBS Querschiene
                         l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim l_AnzahlMeterProStange As Decimal = l_Schienenposten.Verpackungseinheit / 1000
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
                                 ' kleinste Stangenlänge ermitteln
                                 Dim l_AnzahlStangen As Decimal = CDec(Math.Ceiling(l_AnzahlMeterProStange / 6.1))
-                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(362004))
+                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(362004))
                                 Dim l_AllerResteAddiert As Decimal = CDec(l_AnzahlMeterProStange - (l_AnzahlStangen * 6.1))
 
                                 If l_AnzahlStangen > 0 Then
@@ -783,10 +783,10 @@ Namespace Renvotro.Gestellsystem
                                 l_AnzahlBohrungenProUnterkonstruktion += l_Schienenposten.Anzahl * 2
                             End If
                         Next
-                        l_UnterkonstruktionAllg = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485070)
+                        l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485070)
 
 
-                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480446)) ' Chronos Schiene
+                    Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480446)) ' Chronos Schiene
                         l_AnzahlBohrungenProUnterkonstruktion = 0
 
                         l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
@@ -795,7 +795,7 @@ Namespace Renvotro.Gestellsystem
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
                                 ' kleinste Stangenlänge ermitteln
                                 Dim l_AnzahlStangen As Decimal = CDec(Math.Ceiling(l_AnzahlMeterProStange / 6.1))
-                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361752))
+                                l_DatenbankArtikelSchiene = Datenbank.ModDatenbank.GetDatabaseSchiene(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(361752))
 
                                 Dim l_AllerResteAddiert As Decimal = CDec(l_AnzahlMeterProStange - (l_AnzahlStangen * 6.1))
 
@@ -809,7 +809,7 @@ Namespace Renvotro.Gestellsystem
                             End If
                         Next
 
-                        l_UnterkonstruktionAllg = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485090)
+                        l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485090)
                 End Select
                 ' The Unterkonstruktion is added only if some bars were counted and a case set its
                 ' article key. If the database lookup finds nothing, it is skipped.
@@ -935,7 +935,7 @@ Namespace Renvotro.Gestellsystem
             For Each l_Klemme As Klemme In Datenbank.ModDatenbank.GetDatabaseKlemmen
                 ' With _isChronos the fixed Chronos article is returned as soon as it is met,
                 ' without checking ArtikelIstVerfuegbar.
-                If _isChronos AndAlso l_Klemme.Artikelnummer = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485110) Then
+                If _isChronos AndAlso l_Klemme.Artikelnummer = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485110) Then
                     Return l_Klemme
                 End If
 
@@ -998,7 +998,7 @@ Namespace Renvotro.Gestellsystem
         Public Function getMittelKlemme(p_PVModul As PVModul, _version2 As Boolean, _isChronos As Boolean) As Klemme
 
             For Each l_Klemme As Klemme In Datenbank.ModDatenbank.GetDatabaseKlemmen
-                If _isChronos AndAlso l_Klemme.Artikelnummer = My.Resources.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485330) Then
+                If _isChronos AndAlso l_Klemme.Artikelnummer = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485330) Then
                     Return l_Klemme
                 End If
 
