@@ -9,17 +9,17 @@ Partial Class UserGeneratorDaten
     Friend WithEvents grpGeneratorDaten As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents labDachtyp As Galnelio.Controls.LabelLanguage
     Friend WithEvents grpDachParameter As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents labDachHoehe As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
-    Friend WithEvents labAusrichtung As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
+    Friend WithEvents labDachHoehe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labAusrichtung As Galnelio.Controls.LabelLanguage
     Friend WithEvents comboBlechdicke As Galnelio.Controls.ComboBox
-    Friend WithEvents labLinkrand As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labObenrand As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labC As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
-    Friend WithEvents labA As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
-    Friend WithEvents labRechtrand As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labB As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
-    Friend WithEvents labUntenrand As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labDachNeigung As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
+    Friend WithEvents labLinkrand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labObenrand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labC As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labA As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labRechtrand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labB As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labUntenrand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labDachNeigung As Galnelio.Controls.LabelLanguage
     Friend WithEvents rbpSatteldach As Galnelio.Controls.RadioButton.RadioButtonPicture
     Friend WithEvents rbpPultdach As Galnelio.Controls.RadioButton.RadioButtonPicture
     Friend WithEvents rbpWalmdach As Galnelio.Controls.RadioButton.RadioButtonPicture

@@ -15,7 +15,6 @@ Imports Galnelio.Controls
 Imports Galnelio.Sprache
 Imports Galnelio.Generator
 
-Namespace Galnelio.Generator
 Partial Public Class UserGeneratorDaten
     Inherits Galnelio.UserControl
     Implements Navigation.IControlUserMainFrame
@@ -89,4 +88,3 @@ Partial Public Class UserGeneratorDaten
     End Sub
 
 End Class
-End Namespace

@@ -1,0 +1,308 @@
+﻿Partial Public Class UserGeneratorDaten
+    Inherits Galnelio.UserControl
+
+    ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
+    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
+    ' die von InitializeComponent.
+    Friend WithEvents CheckBoxAufgestaendert As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxModulausrichtungSueden As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxTrapezblech As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxTrapezblechZweispaltig As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkAutoMontageebene As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkDddachFreistellVordergrund As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkbx_Cust_konterlattung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents ComboDachdeckung As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents ComboMaterial As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbDachkonstruktion As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbModulausrichtung As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbSchneelastzone As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbWindzone As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_DachausrichtungKleinMP1 As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_Dacheindeckung As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_auswahl_Blech As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_auswahl_Stahl As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbo_Dachkonstruktion As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbo_startposziegelraster As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cmbDachkonstruktion As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cmbMaxModulreihenzahl As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents Label28 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelAbstandPfetten As Galnelio.Controls.LabelLanguage
+    Friend WithEvents label_lbl_cust_EckTrapezFarbe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents label_staehleblech As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lbModulAusrichtung As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblAnzahlModule As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblDachueberstand As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblEingabe1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblEingabe2 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblEingabe3 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblEingabe4 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblFirsthoehe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblTraufhoehe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lbl_Cust_TrapeztafelFarbe_Gruppieren As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lbl_cust_EckTrapezFarbe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents KantenDDW_Blechdicke_Rinne1000 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents KantenDDW_Blechdicke_Stirn1000 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents blechDropdown As Galnelio.Controls.LabelLanguage
+    Friend WithEvents kantenDropdownGiebelActive As Galnelio.Controls.LabelLanguage
+    Friend WithEvents kantenDropdownTraufeActive As Galnelio.Controls.LabelLanguage
+    Friend WithEvents NumericUpDownAbstandPfetten As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownAzimut As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownDachbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownDachlaenge As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownDachneigung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownGebaeudehoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownSparrenabstand As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownVorgabe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownZusatzbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownZusatzhoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents NumericUpDownZusatzlaenge As Galnelio.Controls.NumericUpDown
+    Friend WithEvents ModulBreiteSpinner As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAbstandModuleHorizontal As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAbstandModuleVertikal As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAbstandModulreihen As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAnstellwinkel As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAnzahlFelder As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAnzahlModulreihen As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAnzahlReihen As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAufstaenderwinkel As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numAzimut As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numDachbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numDachlaenge As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numDachneigung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numDachueberstand As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numFirsthoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numFirstlaenge As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numGebaeudehoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numKrueppelwalmhoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numLeistungGesamt As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numModulausrichtung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numModulbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numModulhoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numNeigung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numTraufhoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents zbRandabstandLinks As Galnelio.Controls.NumericUpDown
+    Friend WithEvents zbRandabstandOben As Galnelio.Controls.NumericUpDown
+    Friend WithEvents zbRandabstandRechts As Galnelio.Controls.NumericUpDown
+    Friend WithEvents zbRandabstandUnten As Galnelio.Controls.NumericUpDown
+    Friend WithEvents TextGebaeudeHoehe As Galnelio.Controls.NumericUpDown
+    Friend WithEvents panModulausrichtung As Galnelio.Controls.Panel
+    Friend WithEvents panSpaltenbreite As Galnelio.Controls.Panel
+    Friend WithEvents panel_Cust_ziegelsysteme As Galnelio.Controls.Panel
+    Friend WithEvents pnlDachOptionen As Galnelio.Controls.Panel
+    Friend WithEvents pnlErgebnis As Galnelio.Controls.Panel
+    Friend WithEvents pnlGenerator2Layout As Galnelio.Controls.Panel
+    Friend WithEvents pnlOptionGeneric1Layout As Galnelio.Controls.Panel
+    Friend WithEvents pnlOptionSchraeg1 As Galnelio.Controls.Panel
+    Friend WithEvents pnlOptionSchraeg2 As Galnelio.Controls.Panel
+    Friend WithEvents pnlWirtschaftlichkeitsdaten As Galnelio.Controls.Panel
+    Friend WithEvents scrMainframeAnteil As Galnelio.Controls.Panel
+    Friend WithEvents tlpOptionOrientierung As Galnelio.Controls.Panel
+    Friend WithEvents picDachform As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents picKreisbogen As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents rb_cust_Blechtafeln As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rb_cust_Staehle As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rb_cust_TrapeztafelFarbe_Gruppieren As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtKeil As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtKrueppelwalm As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtMansard As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtPult As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtSattel As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtVordach As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtWalm As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachArtZelt As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbnDachartFlach As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbpAufstaendert As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpFassade As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpFreiflaeche As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpMontageAufdach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpMontageFlachdach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpMontageIndach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpMontageSchraegdach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpPVAbgehaengt As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpPVAufgestaendert As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpPVFlachdach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpPVMast As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbpSchraegdach As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents buAuslegungStarten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buBerechnungStarten As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buModuleBelegen As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buVerschattung As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents txtAnstellwinkel As Galnelio.Controls.TextBox
+    Friend WithEvents txtDachbreite As Galnelio.Controls.TextBox
+    Friend WithEvents txtDachlaenge As Galnelio.Controls.TextBox
+    Friend WithEvents txtDachneigung As Galnelio.Controls.TextBox
+    Friend WithEvents txtFirstkanteHöhe2 As Galnelio.Controls.TextBox
+    Friend WithEvents txtFirstkappenhöhe As Galnelio.Controls.TextBox
+    Friend WithEvents txtGebaeudehoehe As Galnelio.Controls.TextBox
+    Friend WithEvents txtHoeheUeberNN As Galnelio.Controls.TextBox
+    Friend WithEvents txtNeigung As Galnelio.Controls.TextBox
+    Friend WithEvents txtNeigungswinkel As Galnelio.Controls.TextBox
+    Friend WithEvents txtRaumausrichtung As Galnelio.Controls.TextBox
+    Friend WithEvents txtSchneelast As Galnelio.Controls.TextBox
+    Friend WithEvents txtSparrenabstand As Galnelio.Controls.TextBox
+    Friend WithEvents txtStreckeFirstKappen As Galnelio.Controls.TextBox
+    Friend WithEvents txtVerlustKabel As Galnelio.Controls.TextBox
+    Friend WithEvents txtVerlustMismatch As Galnelio.Controls.TextBox
+    Friend WithEvents txtVerlustVerschmutzung As Galnelio.Controls.TextBox
+    Friend WithEvents txtVerlustWechselrichter As Galnelio.Controls.TextBox
+    Friend WithEvents txtWindlast As Galnelio.Controls.TextBox
+
+    ''' <summary>
+    ''' Schlüssel für die Übersetzung der Kopfzeile an der Seite (setzt InitializeComponent).
+    ''' </summary>
+    Public Property SideHeaderTextKey As String
+
+    Public Sub New()
+        InitializeComponent()
+        InitializeSteuerelemente()
+    End Sub
+
+    Private Sub InitializeSteuerelemente()
+        Me.CheckBoxAufgestaendert = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBoxAufgestaendert", .Visible = False}
+        Me.CheckBoxModulausrichtungSueden = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBoxModulausrichtungSueden", .Visible = False}
+        Me.CheckBoxTrapezblech = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBoxTrapezblech", .Visible = False}
+        Me.CheckBoxTrapezblechZweispaltig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBoxTrapezblechZweispaltig", .Visible = False}
+        Me.chkAutoMontageebene = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkAutoMontageebene", .Visible = False}
+        Me.chkDddachFreistellVordergrund = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDddachFreistellVordergrund", .Visible = False}
+        Me.chkbx_Cust_konterlattung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkbx_Cust_konterlattung", .Visible = False}
+        Me.ComboDachdeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboDachdeckung", .Visible = False}
+        Me.ComboMaterial = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboMaterial", .Visible = False}
+        Me.cbDachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbDachkonstruktion", .Visible = False}
+        Me.cbModulausrichtung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbModulausrichtung", .Visible = False}
+        Me.cbSchneelastzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbSchneelastzone", .Visible = False}
+        Me.cbWindzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbWindzone", .Visible = False}
+        Me.cb_DachausrichtungKleinMP1 = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_DachausrichtungKleinMP1", .Visible = False}
+        Me.cb_Dacheindeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Dacheindeckung", .Visible = False}
+        Me.cb_auswahl_Blech = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Blech", .Visible = False}
+        Me.cb_auswahl_Stahl = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Stahl", .Visible = False}
+        Me.cbo_Dachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbo_Dachkonstruktion", .Visible = False}
+        Me.cbo_startposziegelraster = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbo_startposziegelraster", .Visible = False}
+        Me.cmbDachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cmbDachkonstruktion", .Visible = False}
+        Me.cmbMaxModulreihenzahl = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cmbMaxModulreihenzahl", .Visible = False}
+        Me.Label28 = New Galnelio.Controls.LabelLanguage() With {.Name = "Label28", .Visible = False}
+        Me.LabelAbstandPfetten = New Galnelio.Controls.LabelLanguage() With {.Name = "LabelAbstandPfetten", .Visible = False}
+        Me.label_lbl_cust_EckTrapezFarbe = New Galnelio.Controls.LabelLanguage() With {.Name = "label_lbl_cust_EckTrapezFarbe", .Visible = False}
+        Me.label_staehleblech = New Galnelio.Controls.LabelLanguage() With {.Name = "label_staehleblech", .Visible = False}
+        Me.lbModulAusrichtung = New Galnelio.Controls.LabelLanguage() With {.Name = "lbModulAusrichtung", .Visible = False}
+        Me.lblAnzahlModule = New Galnelio.Controls.LabelLanguage() With {.Name = "lblAnzahlModule", .Visible = False}
+        Me.lblDachueberstand = New Galnelio.Controls.LabelLanguage() With {.Name = "lblDachueberstand", .Visible = False}
+        Me.lblEingabe1 = New Galnelio.Controls.LabelLanguage() With {.Name = "lblEingabe1", .Visible = False}
+        Me.lblEingabe2 = New Galnelio.Controls.LabelLanguage() With {.Name = "lblEingabe2", .Visible = False}
+        Me.lblEingabe3 = New Galnelio.Controls.LabelLanguage() With {.Name = "lblEingabe3", .Visible = False}
+        Me.lblEingabe4 = New Galnelio.Controls.LabelLanguage() With {.Name = "lblEingabe4", .Visible = False}
+        Me.lblFirsthoehe = New Galnelio.Controls.LabelLanguage() With {.Name = "lblFirsthoehe", .Visible = False}
+        Me.lblTraufhoehe = New Galnelio.Controls.LabelLanguage() With {.Name = "lblTraufhoehe", .Visible = False}
+        Me.lbl_Cust_TrapeztafelFarbe_Gruppieren = New Galnelio.Controls.LabelLanguage() With {.Name = "lbl_Cust_TrapeztafelFarbe_Gruppieren", .Visible = False}
+        Me.lbl_cust_EckTrapezFarbe = New Galnelio.Controls.LabelLanguage() With {.Name = "lbl_cust_EckTrapezFarbe", .Visible = False}
+        Me.KantenDDW_Blechdicke_Rinne1000 = New Galnelio.Controls.LabelLanguage() With {.Name = "KantenDDW_Blechdicke_Rinne1000", .Visible = False}
+        Me.KantenDDW_Blechdicke_Stirn1000 = New Galnelio.Controls.LabelLanguage() With {.Name = "KantenDDW_Blechdicke_Stirn1000", .Visible = False}
+        Me.blechDropdown = New Galnelio.Controls.LabelLanguage() With {.Name = "blechDropdown", .Visible = False}
+        Me.kantenDropdownGiebelActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownGiebelActive", .Visible = False}
+        Me.kantenDropdownTraufeActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownTraufeActive", .Visible = False}
+        Me.NumericUpDownAbstandPfetten = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAbstandPfetten", .Visible = False}
+        Me.NumericUpDownAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAzimut", .Visible = False}
+        Me.NumericUpDownDachbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachbreite", .Visible = False}
+        Me.NumericUpDownDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachlaenge", .Visible = False}
+        Me.NumericUpDownDachneigung = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachneigung", .Visible = False}
+        Me.NumericUpDownGebaeudehoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownGebaeudehoehe", .Visible = False}
+        Me.NumericUpDownSparrenabstand = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownSparrenabstand", .Visible = False}
+        Me.NumericUpDownVorgabe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownVorgabe", .Visible = False}
+        Me.NumericUpDownZusatzbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownZusatzbreite", .Visible = False}
+        Me.NumericUpDownZusatzhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownZusatzhoehe", .Visible = False}
+        Me.NumericUpDownZusatzlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownZusatzlaenge", .Visible = False}
+        Me.ModulBreiteSpinner = New Galnelio.Controls.NumericUpDown() With {.Name = "ModulBreiteSpinner", .Visible = False}
+        Me.numAbstandModuleHorizontal = New Galnelio.Controls.NumericUpDown() With {.Name = "numAbstandModuleHorizontal", .Visible = False}
+        Me.numAbstandModuleVertikal = New Galnelio.Controls.NumericUpDown() With {.Name = "numAbstandModuleVertikal", .Visible = False}
+        Me.numAbstandModulreihen = New Galnelio.Controls.NumericUpDown() With {.Name = "numAbstandModulreihen", .Visible = False}
+        Me.numAnstellwinkel = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnstellwinkel", .Visible = False}
+        Me.numAnzahlFelder = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnzahlFelder", .Visible = False}
+        Me.numAnzahlModulreihen = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnzahlModulreihen", .Visible = False}
+        Me.numAnzahlReihen = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnzahlReihen", .Visible = False}
+        Me.numAufstaenderwinkel = New Galnelio.Controls.NumericUpDown() With {.Name = "numAufstaenderwinkel", .Visible = False}
+        Me.numAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "numAzimut", .Visible = False}
+        Me.numDachbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachbreite", .Visible = False}
+        Me.numDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachlaenge", .Visible = False}
+        Me.numDachneigung = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachneigung", .Visible = False}
+        Me.numDachueberstand = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachueberstand", .Visible = False}
+        Me.numFirsthoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numFirsthoehe", .Visible = False}
+        Me.numFirstlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "numFirstlaenge", .Visible = False}
+        Me.numGebaeudehoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numGebaeudehoehe", .Visible = False}
+        Me.numKrueppelwalmhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numKrueppelwalmhoehe", .Visible = False}
+        Me.numLeistungGesamt = New Galnelio.Controls.NumericUpDown() With {.Name = "numLeistungGesamt", .Visible = False}
+        Me.numModulausrichtung = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulausrichtung", .Visible = False}
+        Me.numModulbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulbreite", .Visible = False}
+        Me.numModulhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulhoehe", .Visible = False}
+        Me.numNeigung = New Galnelio.Controls.NumericUpDown() With {.Name = "numNeigung", .Visible = False}
+        Me.numTraufhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numTraufhoehe", .Visible = False}
+        Me.zbRandabstandLinks = New Galnelio.Controls.NumericUpDown() With {.Name = "zbRandabstandLinks", .Visible = False}
+        Me.zbRandabstandOben = New Galnelio.Controls.NumericUpDown() With {.Name = "zbRandabstandOben", .Visible = False}
+        Me.zbRandabstandRechts = New Galnelio.Controls.NumericUpDown() With {.Name = "zbRandabstandRechts", .Visible = False}
+        Me.zbRandabstandUnten = New Galnelio.Controls.NumericUpDown() With {.Name = "zbRandabstandUnten", .Visible = False}
+        Me.TextGebaeudeHoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "TextGebaeudeHoehe", .Visible = False}
+        Me.panModulausrichtung = New Galnelio.Controls.Panel() With {.Name = "panModulausrichtung", .Visible = False}
+        Me.panSpaltenbreite = New Galnelio.Controls.Panel() With {.Name = "panSpaltenbreite", .Visible = False}
+        Me.panel_Cust_ziegelsysteme = New Galnelio.Controls.Panel() With {.Name = "panel_Cust_ziegelsysteme", .Visible = False}
+        Me.pnlDachOptionen = New Galnelio.Controls.Panel() With {.Name = "pnlDachOptionen", .Visible = False}
+        Me.pnlErgebnis = New Galnelio.Controls.Panel() With {.Name = "pnlErgebnis", .Visible = False}
+        Me.pnlGenerator2Layout = New Galnelio.Controls.Panel() With {.Name = "pnlGenerator2Layout", .Visible = False}
+        Me.pnlOptionGeneric1Layout = New Galnelio.Controls.Panel() With {.Name = "pnlOptionGeneric1Layout", .Visible = False}
+        Me.pnlOptionSchraeg1 = New Galnelio.Controls.Panel() With {.Name = "pnlOptionSchraeg1", .Visible = False}
+        Me.pnlOptionSchraeg2 = New Galnelio.Controls.Panel() With {.Name = "pnlOptionSchraeg2", .Visible = False}
+        Me.pnlWirtschaftlichkeitsdaten = New Galnelio.Controls.Panel() With {.Name = "pnlWirtschaftlichkeitsdaten", .Visible = False}
+        Me.scrMainframeAnteil = New Galnelio.Controls.Panel() With {.Name = "scrMainframeAnteil", .Visible = False}
+        Me.tlpOptionOrientierung = New Galnelio.Controls.Panel() With {.Name = "tlpOptionOrientierung", .Visible = False}
+        Me.picDachform = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "picDachform", .Visible = False}
+        Me.picKreisbogen = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "picKreisbogen", .Visible = False}
+        Me.rb_cust_Blechtafeln = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rb_cust_Blechtafeln", .Visible = False}
+        Me.rb_cust_Staehle = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rb_cust_Staehle", .Visible = False}
+        Me.rb_cust_TrapeztafelFarbe_Gruppieren = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rb_cust_TrapeztafelFarbe_Gruppieren", .Visible = False}
+        Me.rbnDachArtKeil = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtKeil", .Visible = False}
+        Me.rbnDachArtKrueppelwalm = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtKrueppelwalm", .Visible = False}
+        Me.rbnDachArtMansard = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtMansard", .Visible = False}
+        Me.rbnDachArtPult = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtPult", .Visible = False}
+        Me.rbnDachArtSattel = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtSattel", .Visible = False}
+        Me.rbnDachArtVordach = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtVordach", .Visible = False}
+        Me.rbnDachArtWalm = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtWalm", .Visible = False}
+        Me.rbnDachArtZelt = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachArtZelt", .Visible = False}
+        Me.rbnDachartFlach = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbnDachartFlach", .Visible = False}
+        Me.rbpAufstaendert = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpAufstaendert", .Visible = False}
+        Me.rbpFassade = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFassade", .Visible = False}
+        Me.rbpFreiflaeche = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFreiflaeche", .Visible = False}
+        Me.rbpMontageAufdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageAufdach", .Visible = False}
+        Me.rbpMontageFlachdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageFlachdach", .Visible = False}
+        Me.rbpMontageIndach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageIndach", .Visible = False}
+        Me.rbpMontageSchraegdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageSchraegdach", .Visible = False}
+        Me.rbpPVAbgehaengt = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPVAbgehaengt", .Visible = False}
+        Me.rbpPVAufgestaendert = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPVAufgestaendert", .Visible = False}
+        Me.rbpPVFlachdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPVFlachdach", .Visible = False}
+        Me.rbpPVMast = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPVMast", .Visible = False}
+        Me.rbpSchraegdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpSchraegdach", .Visible = False}
+        Me.buAuslegungStarten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buAuslegungStarten", .Visible = False}
+        Me.buBerechnungStarten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buBerechnungStarten", .Visible = False}
+        Me.buModuleBelegen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buModuleBelegen", .Visible = False}
+        Me.buVerschattung = New Galnelio.Controls.ButtonLanguage() With {.Name = "buVerschattung", .Visible = False}
+        Me.txtAnstellwinkel = New Galnelio.Controls.TextBox() With {.Name = "txtAnstellwinkel", .Visible = False}
+        Me.txtDachbreite = New Galnelio.Controls.TextBox() With {.Name = "txtDachbreite", .Visible = False}
+        Me.txtDachlaenge = New Galnelio.Controls.TextBox() With {.Name = "txtDachlaenge", .Visible = False}
+        Me.txtDachneigung = New Galnelio.Controls.TextBox() With {.Name = "txtDachneigung", .Visible = False}
+        Me.txtFirstkanteHöhe2 = New Galnelio.Controls.TextBox() With {.Name = "txtFirstkanteHöhe2", .Visible = False}
+        Me.txtFirstkappenhöhe = New Galnelio.Controls.TextBox() With {.Name = "txtFirstkappenhöhe", .Visible = False}
+        Me.txtGebaeudehoehe = New Galnelio.Controls.TextBox() With {.Name = "txtGebaeudehoehe", .Visible = False}
+        Me.txtHoeheUeberNN = New Galnelio.Controls.TextBox() With {.Name = "txtHoeheUeberNN", .Visible = False}
+        Me.txtNeigung = New Galnelio.Controls.TextBox() With {.Name = "txtNeigung", .Visible = False}
+        Me.txtNeigungswinkel = New Galnelio.Controls.TextBox() With {.Name = "txtNeigungswinkel", .Visible = False}
+        Me.txtRaumausrichtung = New Galnelio.Controls.TextBox() With {.Name = "txtRaumausrichtung", .Visible = False}
+        Me.txtSchneelast = New Galnelio.Controls.TextBox() With {.Name = "txtSchneelast", .Visible = False}
+        Me.txtSparrenabstand = New Galnelio.Controls.TextBox() With {.Name = "txtSparrenabstand", .Visible = False}
+        Me.txtStreckeFirstKappen = New Galnelio.Controls.TextBox() With {.Name = "txtStreckeFirstKappen", .Visible = False}
+        Me.txtVerlustKabel = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustKabel", .Visible = False}
+        Me.txtVerlustMismatch = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustMismatch", .Visible = False}
+        Me.txtVerlustVerschmutzung = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustVerschmutzung", .Visible = False}
+        Me.txtVerlustWechselrichter = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustWechselrichter", .Visible = False}
+        Me.txtWindlast = New Galnelio.Controls.TextBox() With {.Name = "txtWindlast", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.CheckBoxAufgestaendert, Me.CheckBoxModulausrichtungSueden, Me.CheckBoxTrapezblech, Me.CheckBoxTrapezblechZweispaltig, Me.chkAutoMontageebene, Me.chkDddachFreistellVordergrund, Me.chkbx_Cust_konterlattung, Me.ComboDachdeckung, Me.ComboMaterial, Me.cbDachkonstruktion, Me.cbModulausrichtung, Me.cbSchneelastzone, Me.cbWindzone, Me.cb_DachausrichtungKleinMP1, Me.cb_Dacheindeckung, Me.cb_auswahl_Blech, Me.cb_auswahl_Stahl, Me.cbo_Dachkonstruktion, Me.cbo_startposziegelraster, Me.cmbDachkonstruktion, Me.cmbMaxModulreihenzahl, Me.Label28, Me.LabelAbstandPfetten, Me.label_lbl_cust_EckTrapezFarbe, Me.label_staehleblech, Me.lbModulAusrichtung, Me.lblAnzahlModule, Me.lblDachueberstand, Me.lblEingabe1, Me.lblEingabe2, Me.lblEingabe3, Me.lblEingabe4, Me.lblFirsthoehe, Me.lblTraufhoehe, Me.lbl_Cust_TrapeztafelFarbe_Gruppieren, Me.lbl_cust_EckTrapezFarbe, Me.KantenDDW_Blechdicke_Rinne1000, Me.KantenDDW_Blechdicke_Stirn1000, Me.blechDropdown, Me.kantenDropdownGiebelActive, Me.kantenDropdownTraufeActive, Me.NumericUpDownAbstandPfetten, Me.NumericUpDownAzimut, Me.NumericUpDownDachbreite, Me.NumericUpDownDachlaenge, Me.NumericUpDownDachneigung, Me.NumericUpDownGebaeudehoehe, Me.NumericUpDownSparrenabstand, Me.NumericUpDownVorgabe, Me.NumericUpDownZusatzbreite, Me.NumericUpDownZusatzhoehe, Me.NumericUpDownZusatzlaenge, Me.ModulBreiteSpinner, Me.numAbstandModuleHorizontal, Me.numAbstandModuleVertikal, Me.numAbstandModulreihen, Me.numAnstellwinkel, Me.numAnzahlFelder, Me.numAnzahlModulreihen, Me.numAnzahlReihen, Me.numAufstaenderwinkel, Me.numAzimut, Me.numDachbreite, Me.numDachlaenge, Me.numDachneigung, Me.numDachueberstand, Me.numFirsthoehe, Me.numFirstlaenge, Me.numGebaeudehoehe, Me.numKrueppelwalmhoehe, Me.numLeistungGesamt, Me.numModulausrichtung, Me.numModulbreite, Me.numModulhoehe, Me.numNeigung, Me.numTraufhoehe, Me.zbRandabstandLinks, Me.zbRandabstandOben, Me.zbRandabstandRechts, Me.zbRandabstandUnten, Me.TextGebaeudeHoehe, Me.panModulausrichtung, Me.panSpaltenbreite, Me.panel_Cust_ziegelsysteme, Me.pnlDachOptionen, Me.pnlErgebnis, Me.pnlGenerator2Layout, Me.pnlOptionGeneric1Layout, Me.pnlOptionSchraeg1, Me.pnlOptionSchraeg2, Me.pnlWirtschaftlichkeitsdaten, Me.scrMainframeAnteil, Me.tlpOptionOrientierung, Me.picDachform, Me.picKreisbogen, Me.rb_cust_Blechtafeln, Me.rb_cust_Staehle, Me.rb_cust_TrapeztafelFarbe_Gruppieren, Me.rbnDachArtKeil, Me.rbnDachArtKrueppelwalm, Me.rbnDachArtMansard, Me.rbnDachArtPult, Me.rbnDachArtSattel, Me.rbnDachArtVordach, Me.rbnDachArtWalm, Me.rbnDachArtZelt, Me.rbnDachartFlach, Me.rbpAufstaendert, Me.rbpFassade, Me.rbpFreiflaeche, Me.rbpMontageAufdach, Me.rbpMontageFlachdach, Me.rbpMontageIndach, Me.rbpMontageSchraegdach, Me.rbpPVAbgehaengt, Me.rbpPVAufgestaendert, Me.rbpPVFlachdach, Me.rbpPVMast, Me.rbpSchraegdach, Me.buAuslegungStarten, Me.buBerechnungStarten, Me.buModuleBelegen, Me.buVerschattung, Me.txtAnstellwinkel, Me.txtDachbreite, Me.txtDachlaenge, Me.txtDachneigung, Me.txtFirstkanteHöhe2, Me.txtFirstkappenhöhe, Me.txtGebaeudehoehe, Me.txtHoeheUeberNN, Me.txtNeigung, Me.txtNeigungswinkel, Me.txtRaumausrichtung, Me.txtSchneelast, Me.txtSparrenabstand, Me.txtStreckeFirstKappen, Me.txtVerlustKabel, Me.txtVerlustMismatch, Me.txtVerlustVerschmutzung, Me.txtVerlustWechselrichter, Me.txtWindlast}
+            Me.Controls.Add(ctrl)
+        Next
+    End Sub
+
+End Class
