@@ -34,7 +34,7 @@ Partial Public Class UserAuswahlModul
     Friend WithEvents labModulAuswahlTitel As Galnelio.Controls.LabelLanguage
     Friend WithEvents buUebernehmen As Galnelio.Controls.ButtonNavLanguage
     Friend WithEvents buFilter As Galnelio.Controls.ButtonNavLanguage
-    Friend WithEvents UserFilterPVModule As GUI.PVGenerator.UserFilterPVModule
+    Friend WithEvents UserFilterPVModule1 As GUI.PVGenerator.UserFilterPVModule
 
 #Region "Navigation"
 	''' <summary>
