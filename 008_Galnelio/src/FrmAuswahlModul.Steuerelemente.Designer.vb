@@ -1,0 +1,110 @@
+﻿Partial Public Class FrmAuswahlModul
+    Inherits FrmBase
+
+    ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
+    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
+    ' die von InitializeComponent.
+    Friend WithEvents pnlAuswahl1 As Galnelio.Controls.Panel
+    Friend WithEvents pnlAuswahl2 As Galnelio.Controls.Panel
+    Friend WithEvents pnlAuswahl3 As Galnelio.Controls.Panel
+    Friend WithEvents picInfoGarleren1 As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents picInfoGarleren2 As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents picInfoGarleren3 As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents PictureGalnelioModul As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents PictureDraufsicht As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents PictureModulbildDraufsicht As Galnelio.Controls.PictureBoxLanguage
+    Friend WithEvents textKurzbeschreibung As Galnelio.Controls.TextBox
+    Friend WithEvents textHerstellermodellBezeichnung As Galnelio.Controls.TextBox
+    Friend WithEvents textModulhersteller As Galnelio.Controls.TextBox
+    Friend WithEvents textModultyp As Galnelio.Controls.TextBox
+    Friend WithEvents textSteckertyp As Galnelio.Controls.TextBox
+    Friend WithEvents textNennleistung As Galnelio.Controls.TextBox
+    Friend WithEvents textIPbewertung As Galnelio.Controls.TextBox
+    Friend WithEvents textGewicht As Galnelio.Controls.TextBox
+    Friend WithEvents textMoeglicheLeistung As Galnelio.Controls.TextBox
+    Friend WithEvents textModulflaeche As Galnelio.Controls.TextBox
+    Friend WithEvents textModulBreite As Galnelio.Controls.TextBox
+    Friend WithEvents textLeistungProQMEinbruch As Galnelio.Controls.TextBox
+    Friend WithEvents textModulhoehe As Galnelio.Controls.TextBox
+    Friend WithEvents textFertigungsart As Galnelio.Controls.TextBox
+    Friend WithEvents textEinspeiseverguetung As Galnelio.Controls.TextBox
+    Friend WithEvents textLinkHersteller As Galnelio.Controls.TextBox
+    Friend WithEvents textLinkInternetdatenblatt As Galnelio.Controls.TextBox
+    Friend WithEvents textMaxModulbreite As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents textMaxModulhoehe As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Friend WithEvents LinkModulbild3d As Galnelio.Controls.LabelLanguage
+    Friend WithEvents m_pdflink As Galnelio.Controls.LabelLanguage
+
+    ''' <summary>
+    ''' Die Herstellerauswahl des Designers (ValueString_Hersteller), unter dem Namen, den der Code liest.
+    ''' </summary>
+    Friend ReadOnly Property comboModulhersteller As Galnelio.Controls.ComboBox
+        Get
+            Return Me.ValueString_Hersteller
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Modellauswahl des Designers (ValueString_Modell): sie hält die PV-Module des gewählten Herstellers.
+    ''' </summary>
+    Friend ReadOnly Property comboModultyp As Galnelio.Controls.ComboBox
+        Get
+            Return Me.ValueString_Modell
+        End Get
+    End Property
+
+    Friend ReadOnly Property comboModul As Galnelio.Controls.ComboBox
+        Get
+            Return Me.ValueString_Modell
+        End Get
+    End Property
+
+    Private m_alsEigenschaftenAnzeigen As Boolean
+
+    ''' <summary>
+    ''' Der Auswahldialog als Dialog von p_parent; p_alsEigenschaftenAnzeigen wie bei setAktiv.
+    ''' </summary>
+    Public Sub New(ByVal p_parent As Form, ByVal p_alsEigenschaftenAnzeigen As Boolean)
+        MyBase.New(p_parent, "")
+        InitializeComponent()
+        InitializeSteuerelemente()
+        m_alsEigenschaftenAnzeigen = p_alsEigenschaftenAnzeigen
+    End Sub
+
+    Private Sub InitializeSteuerelemente()
+        Me.pnlAuswahl1 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl1", .Visible = False}
+        Me.pnlAuswahl2 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl2", .Visible = False}
+        Me.pnlAuswahl3 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl3", .Visible = False}
+        Me.picInfoGarleren1 = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "picInfoGarleren1", .Visible = False}
+        Me.picInfoGarleren2 = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "picInfoGarleren2", .Visible = False}
+        Me.picInfoGarleren3 = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "picInfoGarleren3", .Visible = False}
+        Me.PictureGalnelioModul = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "PictureGalnelioModul", .Visible = False}
+        Me.PictureDraufsicht = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "PictureDraufsicht", .Visible = False}
+        Me.PictureModulbildDraufsicht = New Galnelio.Controls.PictureBoxLanguage() With {.Name = "PictureModulbildDraufsicht", .Visible = False}
+        Me.textKurzbeschreibung = New Galnelio.Controls.TextBox() With {.Name = "textKurzbeschreibung", .Visible = False}
+        Me.textHerstellermodellBezeichnung = New Galnelio.Controls.TextBox() With {.Name = "textHerstellermodellBezeichnung", .Visible = False}
+        Me.textModulhersteller = New Galnelio.Controls.TextBox() With {.Name = "textModulhersteller", .Visible = False}
+        Me.textModultyp = New Galnelio.Controls.TextBox() With {.Name = "textModultyp", .Visible = False}
+        Me.textSteckertyp = New Galnelio.Controls.TextBox() With {.Name = "textSteckertyp", .Visible = False}
+        Me.textNennleistung = New Galnelio.Controls.TextBox() With {.Name = "textNennleistung", .Visible = False}
+        Me.textIPbewertung = New Galnelio.Controls.TextBox() With {.Name = "textIPbewertung", .Visible = False}
+        Me.textGewicht = New Galnelio.Controls.TextBox() With {.Name = "textGewicht", .Visible = False}
+        Me.textMoeglicheLeistung = New Galnelio.Controls.TextBox() With {.Name = "textMoeglicheLeistung", .Visible = False}
+        Me.textModulflaeche = New Galnelio.Controls.TextBox() With {.Name = "textModulflaeche", .Visible = False}
+        Me.textModulBreite = New Galnelio.Controls.TextBox() With {.Name = "textModulBreite", .Visible = False}
+        Me.textLeistungProQMEinbruch = New Galnelio.Controls.TextBox() With {.Name = "textLeistungProQMEinbruch", .Visible = False}
+        Me.textModulhoehe = New Galnelio.Controls.TextBox() With {.Name = "textModulhoehe", .Visible = False}
+        Me.textFertigungsart = New Galnelio.Controls.TextBox() With {.Name = "textFertigungsart", .Visible = False}
+        Me.textEinspeiseverguetung = New Galnelio.Controls.TextBox() With {.Name = "textEinspeiseverguetung", .Visible = False}
+        Me.textLinkHersteller = New Galnelio.Controls.TextBox() With {.Name = "textLinkHersteller", .Visible = False}
+        Me.textLinkInternetdatenblatt = New Galnelio.Controls.TextBox() With {.Name = "textLinkInternetdatenblatt", .Visible = False}
+        Me.textMaxModulbreite = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "textMaxModulbreite", .Visible = False}
+        Me.textMaxModulhoehe = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "textMaxModulhoehe", .Visible = False}
+        Me.LinkModulbild3d = New Galnelio.Controls.LabelLanguage() With {.Name = "LinkModulbild3d", .Visible = False}
+        Me.m_pdflink = New Galnelio.Controls.LabelLanguage() With {.Name = "m_pdflink", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.pnlAuswahl1, Me.pnlAuswahl2, Me.pnlAuswahl3, Me.picInfoGarleren1, Me.picInfoGarleren2, Me.picInfoGarleren3, Me.PictureGalnelioModul, Me.PictureDraufsicht, Me.PictureModulbildDraufsicht, Me.textKurzbeschreibung, Me.textHerstellermodellBezeichnung, Me.textModulhersteller, Me.textModultyp, Me.textSteckertyp, Me.textNennleistung, Me.textIPbewertung, Me.textGewicht, Me.textMoeglicheLeistung, Me.textModulflaeche, Me.textModulBreite, Me.textLeistungProQMEinbruch, Me.textModulhoehe, Me.textFertigungsart, Me.textEinspeiseverguetung, Me.textLinkHersteller, Me.textLinkInternetdatenblatt, Me.textMaxModulbreite, Me.textMaxModulhoehe, Me.LinkModulbild3d, Me.m_pdflink}
+            Me.Controls.Add(ctrl)
+        Next
+    End Sub
+
+End Class
