@@ -14,6 +14,7 @@ Partial Public Class UserModulfeld
 
     Public Sub New(ByVal p_ParentForm As Form)
         InitializeComponent()
+        InitializeSteuerelemente()
         myParentForm = p_ParentForm
     End Sub
 
