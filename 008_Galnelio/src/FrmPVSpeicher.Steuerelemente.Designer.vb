@@ -1,0 +1,240 @@
+﻿Partial Public Class FrmPVSpeicher
+    Inherits FrmDatabase
+
+    ' Diese Steuerelemente erzeugt kein Designer-Teil: sie werden hier angelegt, die deklarierten
+    ' untereinander angeordnet, die nur vom Code gelesenen unsichtbar.
+    Friend WithEvents lvPVSpeicher As Galnelio.Controls.ListView
+    Friend WithEvents lvPVSpeicherCopy As Galnelio.Controls.ListView
+    Friend WithEvents LVBatterie As Galnelio.Controls.ListView
+    Friend WithEvents ListViewCopy As Galnelio.Controls.ListView
+    Friend WithEvents lvListeVorlage As Galnelio.Controls.ListView
+    Friend WithEvents panExport As Galnelio.Controls.Panel
+    Friend WithEvents panHinweis As Galnelio.Controls.Panel
+    Friend WithEvents pnlWechselrichterkombination As Galnelio.Controls.Panel
+    Friend WithEvents rbExport As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbCopy As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbBenutzerListe As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents buDelete As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buNew As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buUebernehmen As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btn_neueSuche As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents txtHersteller As Galnelio.Controls.TextBox
+    Friend WithEvents txtTypenbezeichnung As Galnelio.Controls.TextBox
+    Friend WithEvents txtModulbezeichnung As Galnelio.Controls.TextBox
+    Friend WithEvents txtArtikelNr As Galnelio.Controls.TextBox
+    Friend WithEvents txtSerie As Galnelio.Controls.TextBox
+    Friend WithEvents txtNennspannung As Galnelio.Controls.TextBox
+    Friend WithEvents txtGewicht As Galnelio.Controls.TextBox
+    Friend WithEvents txtNotiz As Galnelio.Controls.TextBox
+    Friend WithEvents txtFreitext As Galnelio.Controls.TextBox
+    Friend WithEvents txtEntladetiefe As Galnelio.Controls.TextBox
+    Friend WithEvents txtWirkungsgradLaden As Galnelio.Controls.TextBox
+    Friend WithEvents txtWirkungsgradEntladen As Galnelio.Controls.TextBox
+    Friend WithEvents txtKapazitaet As Galnelio.Controls.TextBox
+    Friend WithEvents txtLebensdauer As Galnelio.Controls.TextBox
+    Friend WithEvents txtJahresgarantie As Galnelio.Controls.TextBox
+    Friend WithEvents txtMaxLadeleistung As Galnelio.Controls.TextBox
+    Friend WithEvents txtMaxEntladeleistung As Galnelio.Controls.TextBox
+    Friend WithEvents txtAnzahlZellen As Galnelio.Controls.TextBox
+    Friend WithEvents tb_Name As Galnelio.Controls.TextBox
+    Friend WithEvents tb_Typ As Galnelio.Controls.TextBox
+    Friend WithEvents tb_WRKompatiblitaet As Galnelio.Controls.TextBox
+    Friend WithEvents WRWirkungsgrad As Galnelio.Controls.TextBox
+    Friend WithEvents WRCount As Galnelio.Controls.TextBox
+    Friend WithEvents tb_BetriebsspannungsStart As Galnelio.Controls.TextBox
+    Friend WithEvents tb_BetriebsspannungsEnde As Galnelio.Controls.TextBox
+    Friend WithEvents tb_Ladeleistung As Galnelio.Controls.TextBox
+    Friend WithEvents tb_Entladeleistung As Galnelio.Controls.TextBox
+    Friend WithEvents ComboBoxZuordnung As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cboStromwert As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cboSystem As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_PSAction As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_PSCount As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents TabContainerDatensaetze As System.Windows.Forms.TabPage
+    Friend WithEvents tabBetriebsdaten As System.Windows.Forms.TabPage
+    Friend WithEvents labHinweis As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labSchreibschutz As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labFreigabe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents chkMaxLadeleistung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkMaxEntladeleistung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkNotstrom As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkPvLadung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkInselbetrieb As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkDreiphasig As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_MaxLadeleistung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_MaxEntladeleistung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Ersatzstrom As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Inselfaehig As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Dreiphasig As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Erweiterbar As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Wechselrichter As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox_Laderegler As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents UltraTextEditor_BenutzerPVArtikelnummerSonS As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraTextEditor_BenutzerPVName As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraTextEditor_BenutzerPVArtikelnummer As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraTextEditor_Batterietyp As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraTextEditor_Hersteller As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents TextBoxDescValueUnit_Zyklen As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Lebensdauer As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Entladetiefe As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Kapazitaet As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Ladewirkungsgrad As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Entladewirkungsgrad As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Ladeleistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Entladeleistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_MaxLadeleistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_MaxEntladeleistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxDescValueUnit_Garantie As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents UltraComboEditor_Foerderfaehig As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraComboEditor_Berechnungssystem As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents grpBox_Daten As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents grpBox_Spannungen As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents grpbox_AcDaten As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents grpbox_DCDaten As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents grp_speicher As Galnelio.Controls.GroupBoxLanguage
+
+    Private Sub InitializeComponent()
+        Me.lvListeOverview = New Galnelio.Controls.ListView() With {.Name = "lvListeOverview", .Location = New System.Drawing.Point(8, 8)}
+        Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport", .Location = New System.Drawing.Point(8, 36)}
+        Me.lvListeCopy = New Galnelio.Controls.ListView() With {.Name = "lvListeCopy", .Location = New System.Drawing.Point(8, 64)}
+        Me.lv_WRKompatiblitaet = New Galnelio.Controls.ListView() With {.Name = "lv_WRKompatiblitaet", .Location = New System.Drawing.Point(8, 92)}
+        Me.comboSystemArt = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSystemArt", .Location = New System.Drawing.Point(8, 120)}
+        Me.comboAktuell = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboAktuell", .Location = New System.Drawing.Point(8, 148)}
+        Me.tb_Hersteller = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Hersteller", .Location = New System.Drawing.Point(8, 176)}
+        Me.tb_Beschreibung_EN = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_EN", .Location = New System.Drawing.Point(8, 204)}
+        Me.tb_Beschreibung_DE = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_DE", .Location = New System.Drawing.Point(8, 232)}
+        Me.tb_Artikelnummer = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Artikelnummer", .Location = New System.Drawing.Point(8, 260)}
+        Me.tb_MaxZyklen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_MaxZyklen", .Location = New System.Drawing.Point(8, 288)}
+        Me.tb_MaxEntladeLesitung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_MaxEntladeLesitung", .Location = New System.Drawing.Point(8, 316)}
+        Me.tb_MaxLadeLesitung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_MaxLadeLesitung", .Location = New System.Drawing.Point(8, 344)}
+        Me.tb_ETAEntladen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ETAEntladen", .Location = New System.Drawing.Point(8, 372)}
+        Me.tb_ETALaden = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ETALaden", .Location = New System.Drawing.Point(8, 400)}
+        Me.tb_DOD = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_DOD", .Location = New System.Drawing.Point(8, 428)}
+        Me.tb_Kapazitaet = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Kapazitaet", .Location = New System.Drawing.Point(8, 456)}
+        Me.tb_AnzahlPhasen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_AnzahlPhasen", .Location = New System.Drawing.Point(8, 484)}
+        Me.tb_ArtikelnummerModule = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ArtikelnummerModule", .Location = New System.Drawing.Point(8, 512)}
+        Me.tb_AnzahlModule = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_AnzahlModule", .Location = New System.Drawing.Point(8, 540)}
+        Me.tb_MaxStrangStrom = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_MaxStrangStrom", .Location = New System.Drawing.Point(8, 568)}
+        Me.tb_MaxStrangspannung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_MaxStrangspannung", .Location = New System.Drawing.Point(8, 596)}
+        Me.buLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLoeschen", .Location = New System.Drawing.Point(8, 624)}
+        Me.buEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEdit", .Location = New System.Drawing.Point(8, 652)}
+        Me.buSave = New Galnelio.Controls.ButtonLanguage() With {.Name = "buSave", .Location = New System.Drawing.Point(8, 680)}
+        Me.buLaenderfreigabe = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLaenderfreigabe", .Location = New System.Drawing.Point(8, 708)}
+        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy", .Location = New System.Drawing.Point(8, 736)}
+        Me.buExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buExport", .Location = New System.Drawing.Point(8, 764)}
+        Me.buImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buImport", .Location = New System.Drawing.Point(8, 792)}
+        Me.buEditNichtEigenePVSpeicher = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEditNichtEigenePVSpeicher", .Location = New System.Drawing.Point(8, 820)}
+        Me.buCloseImportExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseImportExport", .Location = New System.Drawing.Point(8, 848)}
+        Me.buCloseOverview = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseOverview", .Location = New System.Drawing.Point(8, 876)}
+        Me.buCloseEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseEdit", .Location = New System.Drawing.Point(8, 904)}
+        Me.buDefaultPVSpeicher = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDefaultPVSpeicher", .Location = New System.Drawing.Point(8, 932)}
+        Me.buReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "buReset", .Location = New System.Drawing.Point(8, 960)}
+        Me.buCloseCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseCopy", .Location = New System.Drawing.Point(8, 988)}
+        Me.bu_WRKompatilitaet = New Galnelio.Controls.ButtonLanguage() With {.Name = "bu_WRKompatilitaet", .Location = New System.Drawing.Point(8, 1016)}
+        Me.buNone = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNone", .Location = New System.Drawing.Point(8, 1044)}
+        Me.labAktuell = New Galnelio.Controls.LabelLanguage() With {.Name = "labAktuell", .Location = New System.Drawing.Point(8, 1072)}
+        Me.labSystemArt = New Galnelio.Controls.LabelLanguage() With {.Name = "labSystemArt", .Location = New System.Drawing.Point(8, 1100)}
+        Me.upSuche = New UserpartArtikelsuche() With {.Name = "upSuche", .Location = New System.Drawing.Point(8, 1128)}
+        Me.cb_Basiseinheit = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_Basiseinheit", .Location = New System.Drawing.Point(8, 1156)}
+        Me.cb_Netzparallel = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_Netzparallel", .Location = New System.Drawing.Point(8, 1184)}
+        Me.cb_Foerderfaehig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_Foerderfaehig", .Location = New System.Drawing.Point(8, 1212)}
+        Me.cb_Drehstromfaehig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_Drehstromfaehig", .Location = New System.Drawing.Point(8, 1240)}
+        Me.cb_PVSWRSet = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_PVSWRSet", .Location = New System.Drawing.Point(8, 1268)}
+        Me.cb_WRKompatiblitaet = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_WRKompatiblitaet", .Location = New System.Drawing.Point(8, 1296)}
+        Me.cbBeachteMaxStrangstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbBeachteMaxStrangstrom", .Location = New System.Drawing.Point(8, 1324)}
+        Me.cbBeachteMaxStrangSpannung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbBeachteMaxStrangSpannung", .Location = New System.Drawing.Point(8, 1352)}
+        Me.lvPVSpeicher = New Galnelio.Controls.ListView() With {.Name = "lvPVSpeicher", .Visible = False}
+        Me.lvPVSpeicherCopy = New Galnelio.Controls.ListView() With {.Name = "lvPVSpeicherCopy", .Visible = False}
+        Me.LVBatterie = New Galnelio.Controls.ListView() With {.Name = "LVBatterie", .Visible = False}
+        Me.ListViewCopy = New Galnelio.Controls.ListView() With {.Name = "ListViewCopy", .Visible = False}
+        Me.lvListeVorlage = New Galnelio.Controls.ListView() With {.Name = "lvListeVorlage", .Visible = False}
+        Me.panExport = New Galnelio.Controls.Panel() With {.Name = "panExport", .Visible = False}
+        Me.panHinweis = New Galnelio.Controls.Panel() With {.Name = "panHinweis", .Visible = False}
+        Me.pnlWechselrichterkombination = New Galnelio.Controls.Panel() With {.Name = "pnlWechselrichterkombination", .Visible = False}
+        Me.rbExport = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbExport", .Visible = False}
+        Me.rbCopy = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbCopy", .Visible = False}
+        Me.rbBenutzerListe = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbBenutzerListe", .Visible = False}
+        Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
+        Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
+        Me.buUebernehmen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmen", .Visible = False}
+        Me.btn_neueSuche = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_neueSuche", .Visible = False}
+        Me.txtHersteller = New Galnelio.Controls.TextBox() With {.Name = "txtHersteller", .Visible = False}
+        Me.txtTypenbezeichnung = New Galnelio.Controls.TextBox() With {.Name = "txtTypenbezeichnung", .Visible = False}
+        Me.txtModulbezeichnung = New Galnelio.Controls.TextBox() With {.Name = "txtModulbezeichnung", .Visible = False}
+        Me.txtArtikelNr = New Galnelio.Controls.TextBox() With {.Name = "txtArtikelNr", .Visible = False}
+        Me.txtSerie = New Galnelio.Controls.TextBox() With {.Name = "txtSerie", .Visible = False}
+        Me.txtNennspannung = New Galnelio.Controls.TextBox() With {.Name = "txtNennspannung", .Visible = False}
+        Me.txtGewicht = New Galnelio.Controls.TextBox() With {.Name = "txtGewicht", .Visible = False}
+        Me.txtNotiz = New Galnelio.Controls.TextBox() With {.Name = "txtNotiz", .Visible = False}
+        Me.txtFreitext = New Galnelio.Controls.TextBox() With {.Name = "txtFreitext", .Visible = False}
+        Me.txtEntladetiefe = New Galnelio.Controls.TextBox() With {.Name = "txtEntladetiefe", .Visible = False}
+        Me.txtWirkungsgradLaden = New Galnelio.Controls.TextBox() With {.Name = "txtWirkungsgradLaden", .Visible = False}
+        Me.txtWirkungsgradEntladen = New Galnelio.Controls.TextBox() With {.Name = "txtWirkungsgradEntladen", .Visible = False}
+        Me.txtKapazitaet = New Galnelio.Controls.TextBox() With {.Name = "txtKapazitaet", .Visible = False}
+        Me.txtLebensdauer = New Galnelio.Controls.TextBox() With {.Name = "txtLebensdauer", .Visible = False}
+        Me.txtJahresgarantie = New Galnelio.Controls.TextBox() With {.Name = "txtJahresgarantie", .Visible = False}
+        Me.txtMaxLadeleistung = New Galnelio.Controls.TextBox() With {.Name = "txtMaxLadeleistung", .Visible = False}
+        Me.txtMaxEntladeleistung = New Galnelio.Controls.TextBox() With {.Name = "txtMaxEntladeleistung", .Visible = False}
+        Me.txtAnzahlZellen = New Galnelio.Controls.TextBox() With {.Name = "txtAnzahlZellen", .Visible = False}
+        Me.tb_Name = New Galnelio.Controls.TextBox() With {.Name = "tb_Name", .Visible = False}
+        Me.tb_Typ = New Galnelio.Controls.TextBox() With {.Name = "tb_Typ", .Visible = False}
+        Me.tb_WRKompatiblitaet = New Galnelio.Controls.TextBox() With {.Name = "tb_WRKompatiblitaet", .Visible = False}
+        Me.WRWirkungsgrad = New Galnelio.Controls.TextBox() With {.Name = "WRWirkungsgrad", .Visible = False}
+        Me.WRCount = New Galnelio.Controls.TextBox() With {.Name = "WRCount", .Visible = False}
+        Me.tb_BetriebsspannungsStart = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsStart", .Visible = False}
+        Me.tb_BetriebsspannungsEnde = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsEnde", .Visible = False}
+        Me.tb_Ladeleistung = New Galnelio.Controls.TextBox() With {.Name = "tb_Ladeleistung", .Visible = False}
+        Me.tb_Entladeleistung = New Galnelio.Controls.TextBox() With {.Name = "tb_Entladeleistung", .Visible = False}
+        Me.ComboBoxZuordnung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZuordnung", .Visible = False}
+        Me.cboStromwert = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboStromwert", .Visible = False}
+        Me.cboSystem = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboSystem", .Visible = False}
+        Me.cb_PSAction = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSAction", .Visible = False}
+        Me.cb_PSCount = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSCount", .Visible = False}
+        Me.TabContainerDatensaetze = New System.Windows.Forms.TabPage() With {.Name = "TabContainerDatensaetze", .Visible = False}
+        Me.tabBetriebsdaten = New System.Windows.Forms.TabPage() With {.Name = "tabBetriebsdaten", .Visible = False}
+        Me.labHinweis = New Galnelio.Controls.LabelLanguage() With {.Name = "labHinweis", .Visible = False}
+        Me.labSchreibschutz = New Galnelio.Controls.LabelLanguage() With {.Name = "labSchreibschutz", .Visible = False}
+        Me.labFreigabe = New Galnelio.Controls.LabelLanguage() With {.Name = "labFreigabe", .Visible = False}
+        Me.chkMaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxLadeleistung", .Visible = False}
+        Me.chkMaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxEntladeleistung", .Visible = False}
+        Me.chkNotstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkNotstrom", .Visible = False}
+        Me.chkPvLadung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkPvLadung", .Visible = False}
+        Me.chkInselbetrieb = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkInselbetrieb", .Visible = False}
+        Me.chkDreiphasig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDreiphasig", .Visible = False}
+        Me.CheckBox_MaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_MaxLadeleistung", .Visible = False}
+        Me.CheckBox_MaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_MaxEntladeleistung", .Visible = False}
+        Me.CheckBox_Ersatzstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Ersatzstrom", .Visible = False}
+        Me.CheckBox_Inselfaehig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Inselfaehig", .Visible = False}
+        Me.CheckBox_Dreiphasig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Dreiphasig", .Visible = False}
+        Me.CheckBox_Erweiterbar = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Erweiterbar", .Visible = False}
+        Me.CheckBox_Wechselrichter = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Wechselrichter", .Visible = False}
+        Me.CheckBox_Laderegler = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Laderegler", .Visible = False}
+        Me.UltraTextEditor_BenutzerPVArtikelnummerSonS = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVArtikelnummerSonS", .Visible = False}
+        Me.UltraTextEditor_BenutzerPVName = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVName", .Visible = False}
+        Me.UltraTextEditor_BenutzerPVArtikelnummer = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVArtikelnummer", .Visible = False}
+        Me.UltraTextEditor_Batterietyp = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_Batterietyp", .Visible = False}
+        Me.UltraTextEditor_Hersteller = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_Hersteller", .Visible = False}
+        Me.TextBoxDescValueUnit_Zyklen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Zyklen", .Visible = False}
+        Me.TextBoxDescValueUnit_Lebensdauer = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Lebensdauer", .Visible = False}
+        Me.TextBoxDescValueUnit_Entladetiefe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladetiefe", .Visible = False}
+        Me.TextBoxDescValueUnit_Kapazitaet = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Kapazitaet", .Visible = False}
+        Me.TextBoxDescValueUnit_Ladewirkungsgrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Ladewirkungsgrad", .Visible = False}
+        Me.TextBoxDescValueUnit_Entladewirkungsgrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladewirkungsgrad", .Visible = False}
+        Me.TextBoxDescValueUnit_Ladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Ladeleistung", .Visible = False}
+        Me.TextBoxDescValueUnit_Entladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladeleistung", .Visible = False}
+        Me.TextBoxDescValueUnit_MaxLadeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_MaxLadeleistung", .Visible = False}
+        Me.TextBoxDescValueUnit_MaxEntladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_MaxEntladeleistung", .Visible = False}
+        Me.TextBoxDescValueUnit_Garantie = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Garantie", .Visible = False}
+        Me.UltraComboEditor_Foerderfaehig = New Infragistics.Win.UltraWinEditors.UltraComboEditor() With {.Name = "UltraComboEditor_Foerderfaehig", .Visible = False}
+        Me.UltraComboEditor_Berechnungssystem = New Infragistics.Win.UltraWinEditors.UltraComboEditor() With {.Name = "UltraComboEditor_Berechnungssystem", .Visible = False}
+        Me.grpBox_Daten = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpBox_Daten", .Visible = False}
+        Me.grpBox_Spannungen = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpBox_Spannungen", .Visible = False}
+        Me.grpbox_AcDaten = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpbox_AcDaten", .Visible = False}
+        Me.grpbox_DCDaten = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpbox_DCDaten", .Visible = False}
+        Me.grp_speicher = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grp_speicher", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListeOverview, Me.lvListeImportExport, Me.lvListeCopy, Me.lv_WRKompatiblitaet, Me.comboSystemArt, Me.comboAktuell, Me.tb_Hersteller, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_Artikelnummer, Me.tb_MaxZyklen, Me.tb_MaxEntladeLesitung, Me.tb_MaxLadeLesitung, Me.tb_ETAEntladen, Me.tb_ETALaden, Me.tb_DOD, Me.tb_Kapazitaet, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buLaenderfreigabe, Me.buCopy, Me.buExport, Me.buImport, Me.buEditNichtEigenePVSpeicher, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultPVSpeicher, Me.buReset, Me.buCloseCopy, Me.bu_WRKompatilitaet, Me.buNone, Me.labAktuell, Me.labSystemArt, Me.upSuche, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.cb_Drehstromfaehig, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.buDelete, Me.buNew, Me.buUebernehmen, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_WRKompatiblitaet, Me.WRWirkungsgrad, Me.WRCount, Me.tb_BetriebsspannungsStart, Me.tb_BetriebsspannungsEnde, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.cb_PSAction, Me.cb_PSCount, Me.TabContainerDatensaetze, Me.tabBetriebsdaten, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkMaxLadeleistung, Me.chkMaxEntladeleistung, Me.chkNotstrom, Me.chkPvLadung, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Batterietyp, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.TextBoxDescValueUnit_Garantie, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher}
+            Me.Controls.Add(ctrl)
+        Next
+    End Sub
+
+End Class

@@ -1,0 +1,73 @@
+﻿Namespace GUI.PVSpeicher
+Partial Public Class UserPVSpeicherErgebnis
+    Inherits Galnelio.UserControl
+
+    ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
+    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
+    ' die von InitializeComponent.
+    Friend WithEvents pnlVerschaltungen As Galnelio.Controls.Panel
+    Friend WithEvents pnlDachElemente As Galnelio.Controls.Panel
+    Friend WithEvents txtAnlageErtrag As Galnelio.Controls.TextBox
+    Friend WithEvents txtAnlageErtragMitAkku As Galnelio.Controls.TextBox
+    Friend WithEvents txtAnlageSpezErtragMitAkku As Galnelio.Controls.TextBox
+    Friend WithEvents txtSelbstverbrauchEigenverbrauch As Galnelio.Controls.TextBox
+    Friend WithEvents txtAnlageSpezErtragOhneAkku As Galnelio.Controls.TextBox
+    Friend WithEvents txtAnlageErtragOhneAkku As Galnelio.Controls.TextBox
+    Friend WithEvents txtSelbstverbrauchOhneAkku As Galnelio.Controls.TextBox
+    Friend WithEvents labEigenverbrauch As Galnelio.Controls.LabelLanguage
+    Friend WithEvents grpEigenverbrach As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents grpGehaltenesDachgewichtRechts As Galnelio.Controls.GroupBoxLanguage
+
+    Public Sub New()
+        InitializeComponent()
+        InitializeSteuerelemente()
+    End Sub
+
+    Private Sub InitializeSteuerelemente()
+        Me.grpAuslegungErgebnis = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpAuslegungErgebnis", .Visible = False}
+        Me.labHelpMessage = New Galnelio.Controls.LabelLanguage() With {.Name = "labHelpMessage", .Visible = False}
+        Me.labGesamtLeistung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labGesamtLeistung", .Visible = False}
+        Me.labPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPhasenschieflast", .Visible = False}
+        Me.labLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labLeistungsverhaeltnis", .Visible = False}
+        Me.labPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPR", .Visible = False}
+        Me.labSpezErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labSpezErtrag", .Visible = False}
+        Me.labAnzahlWR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlWR", .Visible = False}
+        Me.labAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlModule", .Visible = False}
+        Me.labCosPhi = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labCosPhi", .Visible = False}
+        Me.labErtragOhneAriegelung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labErtragOhneAriegelung", .Visible = False}
+        Me.labAkkuIntegriert = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAkkuIntegriert", .Visible = False}
+        Me.labAutarkiequote = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAutarkiequote", .Visible = False}
+        Me.labEigenverbrauchsquote = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labEigenverbrauchsquote", .Visible = False}
+        Me.labAkkuGroesse = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAkkuGroesse", .Visible = False}
+        Me.labAkkuTyp = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAkkuTyp", .Visible = False}
+        Me.labAkkuHersteller = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAkkuHersteller", .Visible = False}
+        Me.labGesamtertrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labGesamtertrag", .Visible = False}
+        Me.pScrollerForItems = New Galnelio.Controls.Panel() With {.Name = "pScrollerForItems", .Visible = False}
+        Me.pDummyScrollingInner = New Galnelio.Controls.Panel() With {.Name = "pDummyScrollingInner", .Visible = False}
+        Me.panAkkuErgebniss = New Galnelio.Controls.Panel() With {.Name = "panAkkuErgebniss", .Visible = False}
+        Me.panAkkuErgebnissDetails = New Galnelio.Controls.Panel() With {.Name = "panAkkuErgebnissDetails", .Visible = False}
+        Me.btnDiagramm_Ertrag = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnDiagramm_Ertrag", .Visible = False}
+        Me.btnAkkuPie = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnAkkuPie", .Visible = False}
+        Me.btnHelp = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnHelp", .Visible = False}
+        Me.btnDetailsMitAkku = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnDetailsMitAkku", .Visible = False}
+        Me.btnDetailsOhneAkku = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnDetailsOhneAkku", .Visible = False}
+        Me.pnlVerschaltungen = New Galnelio.Controls.Panel() With {.Name = "pnlVerschaltungen", .Visible = False}
+        Me.pnlDachElemente = New Galnelio.Controls.Panel() With {.Name = "pnlDachElemente", .Visible = False}
+        Me.txtAnlageErtrag = New Galnelio.Controls.TextBox() With {.Name = "txtAnlageErtrag", .Visible = False}
+        Me.txtAnlageErtragMitAkku = New Galnelio.Controls.TextBox() With {.Name = "txtAnlageErtragMitAkku", .Visible = False}
+        Me.txtAnlageSpezErtragMitAkku = New Galnelio.Controls.TextBox() With {.Name = "txtAnlageSpezErtragMitAkku", .Visible = False}
+        Me.txtSelbstverbrauchEigenverbrauch = New Galnelio.Controls.TextBox() With {.Name = "txtSelbstverbrauchEigenverbrauch", .Visible = False}
+        Me.txtAnlageSpezErtragOhneAkku = New Galnelio.Controls.TextBox() With {.Name = "txtAnlageSpezErtragOhneAkku", .Visible = False}
+        Me.txtAnlageErtragOhneAkku = New Galnelio.Controls.TextBox() With {.Name = "txtAnlageErtragOhneAkku", .Visible = False}
+        Me.txtSelbstverbrauchOhneAkku = New Galnelio.Controls.TextBox() With {.Name = "txtSelbstverbrauchOhneAkku", .Visible = False}
+        Me.labEigenverbrauch = New Galnelio.Controls.LabelLanguage() With {.Name = "labEigenverbrauch", .Visible = False}
+        Me.grpEigenverbrach = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpEigenverbrach", .Visible = False}
+        Me.grpGehaltenesDachgewichtRechts = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpGehaltenesDachgewichtRechts", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts}
+            Me.Controls.Add(ctrl)
+        Next
+    End Sub
+
+End Class
+
+End Namespace
