@@ -102,6 +102,16 @@
         fillListViews()
     End Sub
 
+    ''' <summary>
+    ''' Ein geändertes oder neues eigenes PV-Modul soll in die Benutzerdatenbank geschrieben werden.
+    ''' </summary>
+    Public Delegate Sub schreibePVModuleInBenutzerDatenbankEventHandler(ByVal sender As Object, ByVal p_PVModul As Galnelio.Artikel.PVModul)
+
+    ''' <summary>
+    ''' Die ganze Liste der eigenen PV-Module soll in die Benutzerdatenbank geschrieben werden.
+    ''' </summary>
+    Public Delegate Sub schreibePVModuleListeInBenutzerDatenbankEventHandler(ByVal sender As Object, ByVal p_PVModuleListe As List(Of Galnelio.Artikel.PVModul))
+
     Private Sub InitializeSteuerelemente()
         Me.buExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buExport", .Visible = False}
         Me.buImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buImport", .Visible = False}

@@ -5,7 +5,7 @@ Partial Class UserGeneratorDaten
     Inherits Galnelio.UserControl
     Implements Galnelio.Navigation.IControlUserMainFrame, Galnelio.Controls.IReloadable
 
-    Friend WithEvents upBlitzschutz As UserpartBlitzschutz
+    Friend WithEvents upBlitzschutz As Galnelio.UserpartBlitzschutz
     Friend WithEvents grpGeneratorDaten As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents labDachtyp As Galnelio.Controls.LabelLanguage
     Friend WithEvents grpDachParameter As Galnelio.Controls.GroupBoxLanguage

@@ -196,8 +196,8 @@ Partial Public Class UserDachZeichnung
             Next
 
             If Not mf Is Nothing Then
-                mf.resetGestellsystem()
-                mf.GestellsystemSchienenVerlaengern(p_ModulUnterMaus, p_Richtung)
+                mf.setzeGestellsystem()
+                mf.schienenVerlaengern(p_ModulUnterMaus, p_Richtung)
             End If
 
             ' Rails and rafter points are rebuilt below from every field. Without clearing, the

@@ -60,11 +60,11 @@ Partial Public Class UserStueckliste
     ''' <summary>
     ''' Always False, so no menu entry for several roofs is offered from here.
     ''' </summary>
-    Public Function showMenuItemMehrereDaecher() As Boolean
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
         Return False
     End Function
 
-    Public Overridable Sub setAktiv()
+    Public Overridable Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
         ' Visibility is set first, because the empty-list status check in erstelleLvListe only
         ' runs while visible.
         Me.Visible = True
