@@ -42,7 +42,7 @@ Partial Public Class UserMenuDachzeichnung
   ''' <summary>
   ''' This is not part of IControlUserMainFrame and always returns True.
   ''' </summary>
-  Public Function showMenuItemMehrereDaecher() As Boolean
+  Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
 
     Return True
 

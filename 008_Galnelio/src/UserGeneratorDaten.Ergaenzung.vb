@@ -1,0 +1,28 @@
+Partial Public Class UserGeneratorDaten
+    Inherits Galnelio.UserControl
+
+    ''' <summary>
+    ''' Die Wahl der Dachart (RadioButtonDachartChanged) unter dem Namen, mit dem schreibeWerteAufGui
+    ''' sie aufruft: p_doAction False setzt nur die Eingaben der Dachart.
+    ''' </summary>
+    Private Sub waehleDachart(ByVal sender As Galnelio.Controls.RadioButton.RadioButtonPicture, ByVal p_doAction As Boolean)
+        RadioButtonDachartChanged(sender, p_doAction)
+    End Sub
+
+    ''' <summary>
+    ''' Die Wahl der Dachart (RadioButtonDachartChanged) unter dem Namen, mit dem die
+    ''' CheckedChanged-Handler der Dachformen sie aufrufen.
+    ''' </summary>
+    Private Sub rbcRadioButton_CheckedChanged(ByVal sender As Galnelio.Controls.RadioButton.RadioButtonPicture, ByVal p_doAction As Boolean)
+        RadioButtonDachartChanged(sender, p_doAction)
+    End Sub
+
+    ''' <summary>
+    ''' Der Sprachtext eines Schlüssels (getSprachText), unter dem Namen, den schreibeWerteAufGui
+    ''' für die Einträge der Modulausrichtung nutzt.
+    ''' </summary>
+    Private Function uebersetze(ByVal p_TextKey As String) As String
+        Return getSprachText(p_TextKey)
+    End Function
+
+End Class
