@@ -59,6 +59,22 @@
         End Get
     End Property
 
+    ''' <summary>
+    ''' Der Filter der Modulauswahl (UserFilterPVModule1 des Designers), unter dem Namen, den der Code liest.
+    ''' </summary>
+    Friend ReadOnly Property userFilterPVModul As GUI.PVGenerator.UserFilterPVModule
+        Get
+            Return Me.UserFilterPVModule1
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Das Fenster, das diesen Dialog geöffnet hat (Hauptfenster oder Programmeinstellungen).
+    ''' </summary>
+    Private Function getMainWindow() As Form
+        Return Me.Owner
+    End Function
+
     Private m_alsEigenschaftenAnzeigen As Boolean
 
     ''' <summary>

@@ -18,6 +18,27 @@
     Friend WithEvents LabelModulArt As Galnelio.Controls.LabelLanguage
     Friend WithEvents ButtonNavLanguage1 As Galnelio.Controls.ButtonNavLanguage
 
+    ''' <summary>
+    ''' Ob die Modulauswahl gerade als Navigationsschritt angezeigt wird (setDeaktiv nimmt es zurück).
+    ''' </summary>
+    Private IsActive As Boolean
+
+    ''' <summary>
+    ''' Das Fenster, in dem die Modulauswahl steht (wie in setAktiv: Hauptfenster oder Programmeinstellungen).
+    ''' </summary>
+    Private ReadOnly Property mainFrame As Form
+        Get
+            Return Me.ParentForm
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Lässt das Hauptfenster die PV-Module (mit p_Filter, Nothing = ungefiltert) an p_func übergeben, wie setAktiv.
+    ''' </summary>
+    Private Sub ZeigePVModule(ByVal p_frmMain As FrmMain, ByVal p_sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal p_func As schreibeWerte)
+        p_frmMain.schreibeWerte(p_sender, p_Filter, p_func)
+    End Sub
+
     Public Sub New()
         InitializeSteuerelemente()
     End Sub
