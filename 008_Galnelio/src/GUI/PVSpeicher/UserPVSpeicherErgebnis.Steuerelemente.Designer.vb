@@ -17,6 +17,7 @@ Partial Public Class UserPVSpeicherErgebnis
     Friend WithEvents labEigenverbrauch As Galnelio.Controls.LabelLanguage
     Friend WithEvents grpEigenverbrach As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents grpGehaltenesDachgewichtRechts As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents pgrAnlageErtrag As Galnelio.Controls.LabelLanguage
 
     Public Sub New()
         InitializeComponent()
@@ -63,7 +64,8 @@ Partial Public Class UserPVSpeicherErgebnis
         Me.labEigenverbrauch = New Galnelio.Controls.LabelLanguage() With {.Name = "labEigenverbrauch", .Visible = False}
         Me.grpEigenverbrach = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpEigenverbrach", .Visible = False}
         Me.grpGehaltenesDachgewichtRechts = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpGehaltenesDachgewichtRechts", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts}
+        Me.pgrAnlageErtrag = New Galnelio.Controls.LabelLanguage() With {.Name = "pgrAnlageErtrag", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts, Me.pgrAnlageErtrag}
             Me.Controls.Add(ctrl)
         Next
     End Sub
