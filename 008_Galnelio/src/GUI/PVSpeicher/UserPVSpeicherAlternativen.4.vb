@@ -62,7 +62,7 @@ Partial Public Class UserPVSpeicherAlternativen
         Dim auslastung As Double
         Dim anzahl As Integer
         Dim modulListe As String
-        Dim storage As PvSpeicher
+        Dim storage As Galnelio.Artikel.PvSpeicher
 
         Me.liv_Results_WithBat.Items.Clear()
 
@@ -91,7 +91,7 @@ Partial Public Class UserPVSpeicherAlternativen
                         ' A count of zero or less falls back to the module count of the battery
                         ' article; that article must be a PvSpeicher or Nothing, otherwise the
                         ' cast throws.
-                        storage = CType(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getSpeichersystem().getAkku().getArtikel(), PvSpeicher)
+                        storage = CType(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getSpeichersystem().getAkku().getArtikel(), Galnelio.Artikel.PvSpeicher)
                         If Not storage Is Nothing AndAlso storage.getAnzahlModule() > 0 Then
                             anzahl = storage.getAnzahlModule()
                         End If

@@ -42,7 +42,7 @@ Partial Public Class UserPVSpeicherErgebnis
             Me.pnlVerschaltungen.Controls.Clear()
 
             Dim found As Boolean = False 'founds just one verschaltung wirechselrichter
-            Dim akku As PvSpeicher = Nothing
+            Dim akku As Galnelio.Artikel.PvSpeicher = Nothing
             ' Circuits are drawn only for 0 <= m_index < m_maxIndex and a non-null list and
             ' combination.
             If Not m_index >= m_maxIndex And m_index >= 0 Then
@@ -68,7 +68,7 @@ Partial Public Class UserPVSpeicherErgebnis
 
                             ' DirectCast throws unless examineWR is a PvSpeicher. found is False
                             ' at this point, so only the null and name tests decide.
-                            akku = DirectCast(kombination.examineWR, PvSpeicher)
+                            akku = DirectCast(kombination.examineWR, Galnelio.Artikel.PvSpeicher)
                         End If
 
                         ' m_listVerschaltungenWieOft runs in parallel with

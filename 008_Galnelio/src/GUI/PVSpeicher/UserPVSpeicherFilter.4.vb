@@ -71,10 +71,10 @@ Partial Public Class UserPVSpeicherFilter
                 Return
             End If
 
-            m_PVSpeicherListe = New List(Of PvSpeicher)
+            m_PVSpeicherListe = New List(Of Galnelio.Artikel.PvSpeicher)
 
-            For Each p As PvSpeicher In ModPVscout.getAkkuDatabase
-                m_PVSpeicherListe.Add(CType(p.Clone, PvSpeicher))
+            For Each p As Galnelio.Artikel.PvSpeicher In ModPVscout.getAkkuDatabase
+                m_PVSpeicherListe.Add(CType(p.Clone, Galnelio.Artikel.PvSpeicher))
             Next
 
             ' Storage products with zero capacity are never offered for selection.
@@ -88,7 +88,7 @@ Partial Public Class UserPVSpeicherFilter
     ''' Befüllt lvHersteller mit allen Herstellern aus <paramref name="p_PVSListe"/>.
     ''' </summary>
     ''' <param name="p_PVSListe"></param>
-    Private Sub initHerstellerLV(ByVal p_PVSListe As List(Of PvSpeicher))
+    Private Sub initHerstellerLV(ByVal p_PVSListe As List(Of Galnelio.Artikel.PvSpeicher))
 
         Me.lvHersteller.Items.Clear()
         If p_PVSListe Is Nothing Then Exit Sub
@@ -104,7 +104,7 @@ Partial Public Class UserPVSpeicherFilter
         Dim arHersteller As New List(Of String)
 
         'Liste ALLER Hersteller der p_PVSListe
-        For Each pPV As PvSpeicher In p_PVSListe
+        For Each pPV As Galnelio.Artikel.PvSpeicher In p_PVSListe
             ' Entries without positive capacity add no manufacturer.
             If pPV.Kapatzitaet_Wh > 0 Then
 
