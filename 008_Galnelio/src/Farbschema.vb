@@ -4,16 +4,16 @@ Imports System.Drawing
 ''' Farben, mit denen die Modulauswahl (UserAuswahlModul.init) ihre Gruppen, Felder und die
 ''' Trennlinie einfärbt.
 ''' </summary>
-Public Module Farbschema
+Public NotInheritable Class Farbschema
 
-    Public ReadOnly Schrift As Color = SystemColors.ControlText
+    Public Shared ReadOnly Schrift As Color = SystemColors.ControlText
 
-    Public ReadOnly Hintergrund As Color = SystemColors.Window
+    Public Shared ReadOnly Hintergrund As Color = SystemColors.Window
 
-    Public ReadOnly HintergrundTitel As Color = SystemColors.Control
+    Public Shared ReadOnly HintergrundTitel As Color = SystemColors.Control
 
-    Public ReadOnly HintergrundFormular As Color = SystemColors.Window
+    Public Shared ReadOnly HintergrundFormular As Color = SystemColors.Window
 
-    Public ReadOnly Linie As Color = SystemColors.ControlDark
+    Public Shared ReadOnly Linie As Color = SystemColors.ControlDark
 
-End Module
+End Class
