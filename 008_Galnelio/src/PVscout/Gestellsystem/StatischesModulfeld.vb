@@ -44,14 +44,14 @@ Namespace PVscout.Gestellsystem
                                                                  ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe) Implements Galnelio.Interface.Berechnung.IModulFeld.setzeGestellsystemInRoofelemente
         Public MustOverride Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Richtung) Implements Galnelio.Interface.Berechnung.IModulFeld.schienenVerlaengern
         Protected MustOverride Function getHakenProQmTheoretisch() As Double
-        Public MustOverride Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint))
+        Public MustOverride Sub setzeGestellsystemInModulfeld(ByVal p_schienen As List(Of Rail), ByVal p_bfm As List(Of RafterPoint)) Implements Galnelio.Interface.Berechnung.IModulFeld.setzeGestellsystemInModulfeld
         Public MustOverride Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), _
                                                                         ByVal p_HochkantAbstandHorizontal_mm As Double, _
                                                                         ByVal p_HochkantAbstandVertikal_mm As Double, _
                                                                         ByVal p_QuerAbstandHorizontal_mm As Double, _
                                                                         ByVal p_QuerAbstandVertikal_mm As Double, _
                                                                         ByRef r_Dach As UserRoofComplete, _
-                                                                        ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+                                                                        ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld) Implements Galnelio.Interface.Berechnung.IModulFeld.erzeugeZusammenGefassteModulFelder
 
 
         ''' <summary>

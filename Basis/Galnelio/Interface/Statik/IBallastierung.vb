@@ -5,6 +5,7 @@ Namespace Galnelio.Interface.Statik
     ''' its sides (Double.MinValue marks a side without a value).
     ''' </summary>
     Public Interface IBallastierung
+        Inherits System.ICloneable, System.IEquatable(Of IBallastierung), System.Xml.Serialization.IXmlSerializable
         ReadOnly Property Anzahl As Integer
         ReadOnly Property Beschriftung As String
         ReadOnly Property Color As System.Drawing.Color
@@ -18,6 +19,11 @@ Namespace Galnelio.Interface.Statik
         Property Ballast_Verteilt_Oben_kg() As Double
         Property Ballast_Verteilt_Rechts_kg() As Double
         Property Ballast_Verteilt_Unten_kg() As Double
+        ''' <summary>Ballast category, its marking colour and the note the ballast fields set and read.</summary>
+        Property Kategorie() As Integer
+        Property KennzeichnungsFarbe() As System.Drawing.Color
+        Property Zusatz() As String
+        ReadOnly Property ContextmenuAnzeigen() As Boolean
     End Interface
 
 End Namespace

@@ -4,6 +4,11 @@ Namespace PVscout.Gestellsystem.IXRATEC
 Public Class GeneratorEinheitReihe
     Inherits PvGeneratorEinheitReihe
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
     ''' <summary>
     ''' Collects the whole row reachable from p_Modul through left and right neighbours; a Nothing
     ''' list starts a new one. Each unit must be a GeneratorEinheitControl, or DirectCast throws.

@@ -4,6 +4,11 @@ Namespace PVscout.Gestellsystem.IXRATEC
 Public Class GeneratorEinheitSpalte
     Inherits PvGeneratorEinheitSpalte
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
     ''' <summary>
     ''' Collects the whole column reachable from p_Einheit through upper and lower neighbours; a
     ''' Nothing list starts a new one. Each unit must be a GeneratorEinheitControl, or DirectCast

@@ -4,6 +4,11 @@ Imports Galnelio.Dachzeichnung.Controls
 Namespace PVscout.Gestellsystem.MiveTro
     Public Class GeneratorEinheitReihe : Inherits PvGeneratorEinheitReihe
 
+        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+            MyBase.New(p_Einheit)
+        End Sub
+
+
         ''' <summary>
         ''' Each unit must be a GeneratorEinheitControl, or DirectCast throws. The result starts
         ''' with the given unit.
@@ -22,6 +27,11 @@ Namespace PVscout.Gestellsystem.MiveTro
         End Function
     End Class
     Public Class GeneratorEinheitSpalte : Inherits PvGeneratorEinheitSpalte
+
+        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+            MyBase.New(p_Einheit)
+        End Sub
+
 
         Protected Overrides Function erweitereSpalte(ByVal p_Einheit As IGeneratorEinheit, ByVal p_Einheiten As List(Of IGeneratorEinheit)) As List(Of IGeneratorEinheit)
             If p_Einheiten Is Nothing Then p_Einheiten = New List(Of IGeneratorEinheit)

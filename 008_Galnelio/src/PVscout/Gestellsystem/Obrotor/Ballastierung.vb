@@ -4,6 +4,63 @@ Namespace PVscout.Gestellsystem.Obrotor
 
 Public Class Ballastierung : Implements Galnelio.Interface.Statik.IBallastierung
 
+    #Region "Die Werte unter den Namen der Dachzeichnung"
+    ''' <summary>Kategorie: 0 zeichnet keinen Rahmen.</summary>
+    Public ReadOnly Property Anzahl As Integer Implements Galnelio.Interface.Statik.IBallastierung.Anzahl
+        Get
+            Return Me.Kategorie
+        End Get
+    End Property
+
+    Public ReadOnly Property Beschriftung As String Implements Galnelio.Interface.Statik.IBallastierung.Beschriftung
+        Get
+            Return Me.Zusatz
+        End Get
+    End Property
+
+    Public ReadOnly Property Color As System.Drawing.Color Implements Galnelio.Interface.Statik.IBallastierung.Color
+        Get
+            Return Me.KennzeichnungsFarbe
+        End Get
+    End Property
+
+    ''' <summary>Der Ballast in der Mitte des Moduls.</summary>
+    Public ReadOnly Property Lila As Double Implements Galnelio.Interface.Statik.IBallastierung.Lila
+        Get
+            Return Me.Ballast_kg
+        End Get
+    End Property
+
+    ''' <summary>Der Ballast links.</summary>
+    Public ReadOnly Property Rauch As Double Implements Galnelio.Interface.Statik.IBallastierung.Rauch
+        Get
+            Return Me.Ballast_Verteilt_Links_kg
+        End Get
+    End Property
+
+    ''' <summary>Der Ballast oben.</summary>
+    Public ReadOnly Property Blau As Double Implements Galnelio.Interface.Statik.IBallastierung.Blau
+        Get
+            Return Me.Ballast_Verteilt_Oben_kg
+        End Get
+    End Property
+
+    ''' <summary>Der Ballast rechts.</summary>
+    Public ReadOnly Property Orange As Double Implements Galnelio.Interface.Statik.IBallastierung.Orange
+        Get
+            Return Me.Ballast_Verteilt_Rechts_kg
+        End Get
+    End Property
+
+    ''' <summary>Der Ballast unten.</summary>
+    Public ReadOnly Property Gelb As Double Implements Galnelio.Interface.Statik.IBallastierung.Gelb
+        Get
+            Return Me.Ballast_Verteilt_Unten_kg
+        End Get
+    End Property
+    #End Region
+
+
     Private m_Ballast_kg As Double
     Private m_Kategorie As Integer
     Private m_Kennzeichnungsfarbe As System.Drawing.Color

@@ -5,6 +5,11 @@ Namespace PVscout.Gestellsystem.Obrotor
 Public Class GeneratorEinheitReihe
     Inherits PvGeneratorEinheitReihe
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
 
     ''' <summary>
     ''' Gathers every unit reachable through left and right neighbours into the given list, or a new

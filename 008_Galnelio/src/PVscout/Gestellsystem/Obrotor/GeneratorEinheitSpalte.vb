@@ -5,6 +5,11 @@ Namespace PVscout.Gestellsystem.Obrotor
 Public Class GeneratorEinheitSpalte
     Inherits PvGeneratorEinheitSpalte
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
     ''' <summary>
     ''' Gathers all units reachable via upper and lower neighbours into the given list, or a new one
     ''' if Nothing, and returns it.

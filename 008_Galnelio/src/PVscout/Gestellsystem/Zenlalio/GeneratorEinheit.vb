@@ -2,6 +2,11 @@ Namespace PVscout.Gestellsystem.Zenlalio
 Public Class GeneratorEinheitSpalte
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitSpalte
 
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
+
     ''' <summary>
     ''' Recursively collects every unit reachable up or down through close-enough neighbours into
     ''' the passed list, which is filled and returned; Nothing starts a new list. Each unit must be
@@ -29,6 +34,11 @@ Public Class GeneratorEinheitSpalte
 End Class
 Public Class GeneratorEinheitReihe
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe
+
+    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        MyBase.New(p_Einheit)
+    End Sub
+
 
     ''' <summary>
     ''' Same walk as erweitereSpalte, but through left and right neighbours.

@@ -3,6 +3,11 @@ Namespace PVscout.Gestellsystem.SelraRio
     Public Class GeneratorEinheitReihe
         Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe
 
+        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+            MyBase.New(p_Einheit)
+        End Sub
+
+
         Protected Overrides Function erweitereReihe(p_Modul As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit, p_Module As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             ' A passed list is extended in place and returned; Nothing starts a new one.
             If p_Module Is Nothing = True Then p_Module = New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
@@ -37,6 +42,11 @@ Namespace PVscout.Gestellsystem.SelraRio
 
     Public Class GeneratorEinheitSpalte
         Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitSpalte
+
+        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+            MyBase.New(p_Einheit)
+        End Sub
+
 
         Protected Overrides Function erweitereSpalte(p_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit, p_Einheiten As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             If p_Einheiten Is Nothing Then p_Einheiten = New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
