@@ -8,13 +8,13 @@ Imports Galnelio.Interface.Gestellsystem
 Namespace PVscout.Gestellsystem.MiveTro
 
 Partial Public Class AufstaenderungOstWest
-    Private m_SonnenEinfallswinkel_Grad As Integer
-    Private m_AufstaenderungWinkel As Integer
-    Private m_BreiteRevisionsgang_mm As Double
 
     Inherits BasisGestellMiveTro
 
     Implements IEindimensionalesGestellsystem
+    Private m_SonnenEinfallswinkel_Grad As Integer
+    Private m_AufstaenderungWinkel As Integer
+    Private m_BreiteRevisionsgang_mm As Double
 
 #Region "Properties"
 

@@ -2,7 +2,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
 Public Class GeneratorEinheitSpalte
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitSpalte
 
-    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+    Public Sub New(ByVal p_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
         MyBase.New(p_Einheit)
     End Sub
 
@@ -35,7 +35,7 @@ End Class
 Public Class GeneratorEinheitReihe
     Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe
 
-    Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+    Public Sub New(ByVal p_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
         MyBase.New(p_Einheit)
     End Sub
 

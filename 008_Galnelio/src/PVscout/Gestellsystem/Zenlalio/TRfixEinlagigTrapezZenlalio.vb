@@ -190,7 +190,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 Return c_TOLERANZ_M
             End Get
         End Property
-        Public Overrides ReadOnly Property IModulfeld As IModulfeld
+        Public Overrides ReadOnly Property IModulfeld As Galnelio.Interface.Gestellsystem.IModulfeld
             Get
                 ' A new module field instance is returned on every access.
                 Return New Global.Zenlalio.Modulfeld.TRfixEinlagigTrapez

@@ -3,7 +3,7 @@ Namespace PVscout.Gestellsystem.SelraRio
     Public Class GeneratorEinheitReihe
         Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitReihe
 
-        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        Public Sub New(ByVal p_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             MyBase.New(p_Einheit)
         End Sub
 
@@ -43,7 +43,7 @@ Namespace PVscout.Gestellsystem.SelraRio
     Public Class GeneratorEinheitSpalte
         Inherits Galnelio.Dachzeichnung.Controls.PvGeneratorEinheitSpalte
 
-        Public Sub New(ByVal p_Einheit As IGeneratorEinheit)
+        Public Sub New(ByVal p_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             MyBase.New(p_Einheit)
         End Sub
 
