@@ -85,7 +85,7 @@ Namespace PVscout.BaseGestellsystem
             Get
                 ' JA as soon as any one parapet height is above 0. Zero or negative heights count
                 ' as no parapet.
-                If Not (Me.HoeheAttikaNord > 0 OrElse Me.HoeheAttikaWest > 0 OrElse Me.HoeheAttikaSued > 0 OrElse Me.HoeheAttikaOst > 0) Then Return Galnelio.Typ.Entscheidung.NEIN
+                If Not (Me.HoeheAttikaNord_mm > 0 OrElse Me.HoeheAttikaWest_mm > 0 OrElse Me.HoeheAttikaSued_mm > 0 OrElse Me.HoeheAttikaOst_mm > 0) Then Return Galnelio.Typ.Entscheidung.NEIN
                 Return Galnelio.Typ.Entscheidung.JA
             End Get
         End Property
@@ -95,23 +95,23 @@ Namespace PVscout.BaseGestellsystem
 
             Dim iGS As Galnelio.Interface.Gestellsystem.IGestellsystem
 
-            Me.GestellsystemArt = CType(p_Art, Global.Obrotor.Typ.Gestellsystem)
+            Me.GsysArt = CType(p_Art, Global.Obrotor.Typ.Gestellsystem)
             Me.Modul = p_modul
-            Me.WindGeschwindigkeitVMin = p_Winddruck_kN_m2
-            Me.SchneelastAmBoden = p_SchneelastAmBoden_kN_m2
-            Me.Neigung = p_Neigung_Grad
-            Me.SonneneinfallswinkelTrapez = p_Sonneneinfallswinkel
+            Me.Winddruck_kN_pro_m2 = p_Winddruck_kN_m2
+            Me.SchneelastAmBoden_kN_pro_m2 = p_SchneelastAmBoden_kN_m2
+            Me.Dachneigung_Grad = p_Neigung_Grad
+            Me.Sonneneinfallswinkel_Grad = p_Sonneneinfallswinkel
             Me.m_AufstaenderungsWinkel = p_Aufstaenderungswinkel
-            Me.HoeheAttikaNord = p_HoeheAttikaNord_mm
-            Me.HoeheAttikaSued = p_HoeheAttikaSued_mm
-            Me.HoeheAttikaWest = p_HoeheAttikaWest_mm
-            Me.HoeheAttikaOst = p_HoeheAttikaOst_mm
+            Me.HoeheAttikaNord_mm = p_HoeheAttikaNord_mm
+            Me.HoeheAttikaSued_mm = p_HoeheAttikaSued_mm
+            Me.HoeheAttikaWest_mm = p_HoeheAttikaWest_mm
+            Me.HoeheAttikaOst_mm = p_HoeheAttikaOst_mm
             Me.OptionBSMA = p_OptionBSMA
             Me.OptionKabelklemmen = p_OptionKabelklemmen
             Me.OptionErdung = p_OptionErdung
-            Me.OptionGeschraubteReihenverbinder = p_OptionGeschraubteReihenverbinder
-            Me.OptionModulTraegerVormontiert = p_OptionModulTraegerVormontiert
-            Me.AnzahlZPHEnBadge = p_AnzahlBiegeWerkzeuge
+            Me.ReihenverbinderGeschraubt = p_OptionGeschraubteReihenverbinder
+            Me.ModultraegerVormontiert = p_OptionModulTraegerVormontiert
+            Me.AnzahlBiegeWerkzeuge = p_AnzahlBiegeWerkzeuge
 
             ' A row spacing of 0 means "not given". The south Mach1 system computes it only after
             ' the settings above are stored. Every other kind uses the fixed 2.31.
@@ -124,10 +124,10 @@ Namespace PVscout.BaseGestellsystem
                 End If
             End If
             Me.ReihenTeilung = p_ReihenTeilung
-            Me.RahmenSteinGroesse = p_SteinGroessePrimaer
+            Me.SteinGroessePrimaer = p_SteinGroessePrimaer
             Me.SteinGroesseSekondaer = p_SteinGroesseSekondaer
             Me.Befestiger = p_Befestiger
-            Me.OptionInOutAktiv = p_istTrapezHF
+            Me.istTrapezHF = p_istTrapezHF
 
             ' A missing kind falls back to the south Mach1 system.
             If p_Art Is Nothing OrElse p_Art = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1 Then
@@ -158,7 +158,7 @@ Namespace PVscout.BaseGestellsystem
                 ' With no object given, the calculation is rebuilt from the stored settings. The
                 ' roof construction is not stored by the other overload, so BETONDACH is always
                 ' passed.
-                Me.erzeugeIGestellsystem(Me.GestellsystemArt, Me.Modul, Me.WindGeschwindigkeitVMin, Me.SchneelastAmBoden, Me.Neigung, Galnelio.Typ.Dachkonstruktion.BETONDACH, Me.SonneneinfallswinkelTrapez, m_AufstaenderungsWinkel, Me.HoeheAttikaNord, Me.HoeheAttikaSued, Me.HoeheAttikaWest, Me.HoeheAttikaOst, Me.OptionBSMA, Me.OptionKabelklemmen, Me.OptionErdung, Me.OptionGeschraubteReihenverbinder, Me.AnzahlZPHEnBadge, Me.ReihenTeilung, Me.RahmenSteinGroesse, Me.SteinGroesseSekondaer, Me.Befestiger, Me.OptionInOutAktiv, Me.OptionModulTraegerVormontiert)
+                Me.erzeugeIGestellsystem(Me.GsysArt, Me.Modul, Me.Winddruck_kN_pro_m2, Me.SchneelastAmBoden_kN_pro_m2, Me.Dachneigung_Grad, Galnelio.Typ.Dachkonstruktion.BETONDACH, Me.Sonneneinfallswinkel_Grad, m_AufstaenderungsWinkel, Me.HoeheAttikaNord_mm, Me.HoeheAttikaSued_mm, Me.HoeheAttikaWest_mm, Me.HoeheAttikaOst_mm, Me.OptionBSMA, Me.OptionKabelklemmen, Me.OptionErdung, Me.ReihenverbinderGeschraubt, Me.AnzahlBiegeWerkzeuge, Me.ReihenTeilung, Me.SteinGroessePrimaer, Me.SteinGroesseSekondaer, Me.Befestiger, Me.istTrapezHF, Me.ModultraegerVormontiert)
                 Return
             End If
 
@@ -170,8 +170,8 @@ Namespace PVscout.BaseGestellsystem
 
             If TypeOf iGestellsystem Is PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest Then
 
-                Me.GestellsystemArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST
-                Me.SonneneinfallswinkelTrapez = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).SystemSonneneinfallswinkel
+                Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST
+                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).SystemSonneneinfallswinkel
                 ' CInt rounds to the nearest integer, with halves going to even, so 12.5 becomes
                 ' 12.
                 Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).AufstaenderungsWinkel)
@@ -180,37 +180,37 @@ Namespace PVscout.BaseGestellsystem
 
                 ' Only the fastener and the in/out option are taken over. The stored sun and tilt
                 ' angles keep their earlier values.
-                Me.GestellsystemArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ
+                Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ
                 Me.Befestiger = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).Befestiger
-                Me.OptionInOutAktiv = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).OptionInOutAktiv
+                Me.istTrapezHF = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).OptionInOutAktiv
 
             Else
 
                 ' Any other BasisGestellObrotor is treated as the south Mach1 system. The casts
                 ' below throw unless it is a Mach1SuedAufstaenderung.
-                Me.GestellsystemArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
-                Me.SonneneinfallswinkelTrapez = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).SystemSonneneinfallswinkel
+                Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
+                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).SystemSonneneinfallswinkel
                 Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).AufstaenderungsWinkel)
 
             End If
 
             ' These values are shared by all three kinds and are copied whatever the branch.
             Me.Modul = iGestellsystem.Modul
-            Me.WindGeschwindigkeitVMin = iGestellsystem.WindGeschwindigkeitVMin
-            Me.SchneelastAmBoden = iGestellsystem.SchneelastAmBoden
-            Me.Neigung = iGestellsystem.Neigung
-            Me.HoeheAttikaNord = iGestellsystem.HoeheAttikaNord
-            Me.HoeheAttikaSued = iGestellsystem.HoeheAttikaSued
-            Me.HoeheAttikaWest = iGestellsystem.HoeheAttikaWest
-            Me.HoeheAttikaOst = iGestellsystem.HoeheAttikaOst
+            Me.Winddruck_kN_pro_m2 = iGestellsystem.WindGeschwindigkeitVMin
+            Me.SchneelastAmBoden_kN_pro_m2 = iGestellsystem.SchneelastAmBoden
+            Me.Dachneigung_Grad = iGestellsystem.Neigung
+            Me.HoeheAttikaNord_mm = iGestellsystem.HoeheAttikaNord
+            Me.HoeheAttikaSued_mm = iGestellsystem.HoeheAttikaSued
+            Me.HoeheAttikaWest_mm = iGestellsystem.HoeheAttikaWest
+            Me.HoeheAttikaOst_mm = iGestellsystem.HoeheAttikaOst
             Me.OptionBSMA = iGestellsystem.OptionBSMA
             Me.OptionKabelklemmen = iGestellsystem.OptionKabelklemmen
             Me.OptionErdung = iGestellsystem.OptionErdung
-            Me.OptionGeschraubteReihenverbinder = iGestellsystem.OptionGeschraubteReihenverbinder
-            Me.OptionModulTraegerVormontiert = iGestellsystem.OptionModulTraegerVormontiert
-            Me.AnzahlZPHEnBadge = iGestellsystem.AnzahlZPHEnBadge
+            Me.ReihenverbinderGeschraubt = iGestellsystem.OptionGeschraubteReihenverbinder
+            Me.ModultraegerVormontiert = iGestellsystem.OptionModulTraegerVormontiert
+            Me.AnzahlBiegeWerkzeuge = iGestellsystem.AnzahlZPHEnBadge
             Me.ReihenTeilung = iGestellsystem.ReihenTeilung
-            Me.RahmenSteinGroesse = iGestellsystem.RahmenSteingroesse
+            Me.SteinGroessePrimaer = iGestellsystem.RahmenSteingroesse
             Me.SteinGroesseSekondaer = iGestellsystem.RahmenSteingroesseSekundaer
 
         End Sub
