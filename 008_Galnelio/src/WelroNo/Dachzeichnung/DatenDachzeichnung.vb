@@ -5,6 +5,13 @@ Namespace PVscout.Dachzeichnung
     Partial Public Class DatenDachzeichnung
         Inherits Galnelio.Dachzeichnung.Data.Dachzeichnung
 
+        ''' <summary>Der gelesene Text, oder p_Ersatz, wenn keiner da ist.</summary>
+        Private Shared Function Nz(ByVal p_Wert As String, ByVal p_Ersatz As String) As String
+            If p_Wert Is Nothing Then Return p_Ersatz
+            Return p_Wert
+        End Function
+
+
 #Region " Methoden - Serialisieren "
 
         ''' <summary>
@@ -58,22 +65,22 @@ Namespace PVscout.Dachzeichnung
             Select Case p_reader.LocalName
 
                 Case "Dachabmessung_a_mm"
-                    m_DachAbmessung_a_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_DachAbmessung_a_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "Dachabmessung_b_mm"
-                    m_DachAbmessung_b_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_DachAbmessung_b_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "Dachabmessung_c_mm"
-                    m_DachAbmessung_c_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_DachAbmessung_c_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "Dachabmessung_d_mm"
-                    m_DachAbmessung_d_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_DachAbmessung_d_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "Dachabmessung_e_mm"
-                    m_DachAbmessung_e_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_DachAbmessung_e_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "SonnenEinfallswinkel_grad"
-                    m_SonnenEinfallwinkel_grad = StringToInteger(p_reader.ReadString(), 0)
+                    m_SonnenEinfallwinkel_grad = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadString(), 0)
 
                 Case "Stahlqualitaet" 'Version 3beta4
                     m_Stahlqualitaet = Nz(p_reader.ReadString(), "")
@@ -82,12 +89,12 @@ Namespace PVscout.Dachzeichnung
                     m_WarInUserDachzeichnung = CBool(Nz(p_reader.ReadString(), ""))
 
                 Case "Blechdicke_mm"
-                    m_Blechdicke_mm = StringToDecimal(p_reader.ReadString(), 0D)
+                    m_Blechdicke_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
                 Case "Dachneigung"
                     ' CInt rounds half to even. For example, 22.5 becomes 22, 23.5 becomes 24 and
                     ' 22.7 becomes 23.
-                    Me.Dachneigung = CInt(StringToDecimal(p_reader.ReadString(), 0D))
+                    Me.Dachneigung = CInt(Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D))
 
                 Case "Gestellsystem", "Gestell" 'Version 3beta3
                     gestellTyp = Type.GetType(p_reader.GetAttribute("Typ"))
@@ -191,16 +198,16 @@ Namespace PVscout.Dachzeichnung
                 Case "FirstRafterInCM"
                     ' The value is parsed with a Single fallback and then converted with CDec. The
                     ' same pattern is used for the other three spacing values below.
-                    m_FirstRafterInCM = CDec(StringToSingle(p_reader.ReadString(), 0.0F))
+                    m_FirstRafterInCM = CDec(Galnelio.Helper.XML.XMLStringToSingle(p_reader.ReadString(), 0.0F))
 
                 Case "RafterAbstandInCM"
-                    m_RafterAbstandInCM = CDec(StringToSingle(p_reader.ReadString(), 0.0F))
+                    m_RafterAbstandInCM = CDec(Galnelio.Helper.XML.XMLStringToSingle(p_reader.ReadString(), 0.0F))
 
                 Case "FirstRoofbeamInCM"
-                    m_FirstRoofbeamInCM = CDec(StringToSingle(p_reader.ReadString(), 0.0F))
+                    m_FirstRoofbeamInCM = CDec(Galnelio.Helper.XML.XMLStringToSingle(p_reader.ReadString(), 0.0F))
 
                 Case "PfettenAbstandInCM"
-                    m_PfettenAbstandInCM = CDec(StringToSingle(p_reader.ReadString(), 0.0F))
+                    m_PfettenAbstandInCM = CDec(Galnelio.Helper.XML.XMLStringToSingle(p_reader.ReadString(), 0.0F))
 
                 ' The spacing values are copied at this moment. FirstRafterInCM,
                 ' RafterAbstandInCM, FirstRoofbeamInCM and PfettenAbstandInCM must come before
@@ -707,7 +714,7 @@ Namespace PVscout.Dachzeichnung
                     End If
 
                 Case "HoeheLattung_mm"
-                    m_HoeheLattung_mm = StringToDouble(p_reader.ReadString(), 0.0R)
+                    m_HoeheLattung_mm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadString(), 0.0R)
 
                 Case Else
                     ' Elements not named here go to the base class, and its result is returned as
