@@ -14,6 +14,134 @@ Partial Public Class Velterex
     Inherits WelroNo.Dachzeichnung.BaseGestellsystem
     Implements ICloneable
 
+    #Region "Die Werte unter den Namen der Maske"
+    ''' <summary>Die Systemart auf dem Dach (Console, Metasole, Variosole).</summary>
+    Public Property GestellsystemArtAufDach() As Ixdalio.Typ.GestellsystemArt
+        Get
+            Return Me.Gestellsystemart
+        End Get
+        Set(ByVal value As Ixdalio.Typ.GestellsystemArt)
+            Me.Gestellsystemart = value
+        End Set
+    End Property
+
+    ''' <summary>Wie VerfeinerungSchneelast.</summary>
+    Public Property SchneelastzoneVerfeinerung() As Galnelio.Standort.Typ.SchneelastzoneVerfeinerung
+        Get
+            Return Me.VerfeinerungSchneelast
+        End Get
+        Set(ByVal value As Galnelio.Standort.Typ.SchneelastzoneVerfeinerung)
+            Me.VerfeinerungSchneelast = value
+        End Set
+    End Property
+
+    ''' <summary>Wie VerfeinerungGelaendekategorie.</summary>
+    Public Property GelaendekategorieVerfeinerung() As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung
+        Get
+            Return Me.VerfeinerungGelaendekategorie
+        End Get
+        Set(ByVal value As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung)
+            Me.VerfeinerungGelaendekategorie = value
+        End Set
+    End Property
+
+    ''' <summary>Wie Topographie.</summary>
+    Public Property StandortTopologie() As Galnelio.Standort.Typ.Topologie
+        Get
+            Return Me.Topographie
+        End Get
+        Set(ByVal value As Galnelio.Standort.Typ.Topologie)
+            Me.Topographie = value
+        End Set
+    End Property
+
+    ''' <summary>Wie SchienenKlemmFarbe.</summary>
+    Public Property Schienenfarbe() As Galnelio.Typ.Farbe
+        Get
+            Return Me.SchienenKlemmFarbe
+        End Get
+        Set(ByVal value As Galnelio.Typ.Farbe)
+            Me.SchienenKlemmFarbe = value
+        End Set
+    End Property
+
+    ''' <summary>Wie KreuzSchienensystem.</summary>
+    Public Property Kreuzverbund() As Boolean
+        Get
+            Return Me.KreuzSchienensystem
+        End Get
+        Set(ByVal value As Boolean)
+            Me.KreuzSchienensystem = value
+        End Set
+    End Property
+
+    ''' <summary>Wie SchieneKlemmeTyp.</summary>
+    Public Property SchienenKlemmenTyp() As Global.Velterex.Typ.SchienenKlemmenTyp
+        Get
+            Return Me.SchieneKlemmeTyp
+        End Get
+        Set(ByVal value As Global.Velterex.Typ.SchienenKlemmenTyp)
+            Me.SchieneKlemmeTyp = value
+        End Set
+    End Property
+
+    ''' <summary>Wie MaterialUnterkonstruktion.</summary>
+    Public Property MaterialDachkonstruktion() As Global.Velterex.Typ.MaterialDachkonstruktion
+        Get
+            Return Me.MaterialUnterkonstruktion
+        End Get
+        Set(ByVal value As Global.Velterex.Typ.MaterialDachkonstruktion)
+            Me.MaterialUnterkonstruktion = value
+        End Set
+    End Property
+
+    ''' <summary>Wie Dachhaken.</summary>
+    Public Property Dachbefestigung() As Galnelio.Interface.Statik.IDachbefestigung
+        Get
+            Return Me.Dachhaken
+        End Get
+        Set(ByVal value As Galnelio.Interface.Statik.IDachbefestigung)
+            Me.Dachhaken = value
+        End Set
+    End Property
+
+    ''' <summary>Wie Kantenclip.</summary>
+    Public Property Kantenschutz() As Boolean
+        Get
+            Return Me.Kantenclip
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Kantenclip = value
+        End Set
+    End Property
+
+    ''' <summary>Die Angaben der Maske zu Belegung, Schienen, Produkt und Standort.</summary>
+    Public Property Belegung As Object
+    Public Property Schienenteilung As Integer
+    Public Property Einfuehrungsschiene As Boolean
+    Public Property Geneigt As Boolean
+    Public Property Sonderausfuehrung As Boolean
+    Public Property Produkt As Galnelio.Artikel.Artikel
+    Public Property Laenge_Klemmung1 As Integer
+    Public Property Laenge_Klemmung2 As Integer
+    Public Property Eigengewicht As Integer
+    Public Property Modulausrichtung As Object
+    Public Property Ausrichtung As Object
+    Public Property Dacheindeckung As Galnelio.Typ.Dacheindeckung
+    Public Property Verstaerkung As Boolean
+    Public Property Land As Object
+    Public Property Standort_Hoehe As Double
+    Public Property Standort_Traufhoehe As Double
+    Public Property Standort_Dachneigung As Double
+    Public Property Standort_Staffelhoehe_hN As Double
+    Public Property Standort_GeschlosseneSchneedecke_Welle As Double
+    Public Property Standort_Bemessungsschneelast_sAd As Double
+    Public Property Standort_Staudruck_q As Double
+    Public Property Standort_Gebaeudebreite As Double
+    Public Property Standort_Insellage As Boolean
+    #End Region
+
+
 
 #Region "Konstanten"
 
