@@ -9,6 +9,38 @@ Namespace PVscout.Gestellsystem.Zenlalio
     ''' <remarks></remarks>
     Partial Public Class TRICFboxOstWestAufstaenderung
         Inherits BasisGestellZenlalio : Implements IEindimensionalesGestellsystem
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.Zenlalio.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_GelaendeKategorie As Galnelio.Standort.Typ.Gelaendekategorie, ByVal p_Windlastzone As Galnelio.Standort.Typ.Windlastzone, ByVal p_Schneelastzone As Galnelio.Standort.Typ.Schneelastzone, ByVal p_GelaendekategorieVerfeinerung As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Klemmsystem As Global.Zenlalio.Typ.Klemmsystem, ByVal p_Aufstaenderungswinkel_Grad As Integer, ByVal p_SonnenEinfallswinkel_Grad As Integer, ByVal p_Verschattungswickel_Grad As Double, ByVal p_Reihenabstand_m As Double, ByVal p_BautenschutzAlu As Boolean, ByVal p_Schienenlaenge_mm As Double, ByVal p_Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_GelaendeKategorie, p_Windlastzone, p_Schneelastzone, p_GelaendekategorieVerfeinerung, p_Dachneigung_Grad, p_Klemmsystem, p_Schienenlaenge_mm, p_Dehnungsfuge)
+            m_TRICFBoxOstWestAufstaenderungsWinkel = p_Aufstaenderungswinkel_Grad
+            m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+            m_Verschattungswickel_Grad = p_Verschattungswickel_Grad
+            m_Reihenabstand_m = p_Reihenabstand_m
+            m_BautenschutzAlu = p_BautenschutzAlu
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As TRICFboxOstWestAufstaenderung)
+            MyBase.New(p_Vorlage)
+            m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+            m_Verschattungswickel_Grad = p_Vorlage.m_Verschattungswickel_Grad
+            m_Reihenabstand_m = p_Vorlage.m_Reihenabstand_m
+            m_BreiteRevisionsgang_mm = p_Vorlage.m_BreiteRevisionsgang_mm
+            m_BautenschutzAlu = p_Vorlage.m_BautenschutzAlu
+            m_BallastProBoxEckKlein = p_Vorlage.m_BallastProBoxEckKlein
+            m_BallastProBoxRandKlein = p_Vorlage.m_BallastProBoxRandKlein
+            m_BallastProBoxStoerKlein = p_Vorlage.m_BallastProBoxStoerKlein
+            m_BallastProBoxNormalKlein = p_Vorlage.m_BallastProBoxNormalKlein
+            m_BallastProBoxEckGross = p_Vorlage.m_BallastProBoxEckGross
+            m_BallastProBoxRandGross = p_Vorlage.m_BallastProBoxRandGross
+            m_BallastProBoxStoerGross = p_Vorlage.m_BallastProBoxStoerGross
+            m_BallastProBoxNormalGross = p_Vorlage.m_BallastProBoxNormalGross
+            m_TRICFBoxOstWestAufstaenderungsWinkel = p_Vorlage.m_TRICFBoxOstWestAufstaenderungsWinkel
+        End Sub
+
         Private m_SonnenEinfallswinkel_Grad As Integer
         Private m_Verschattungswickel_Grad As Double
         Private m_Reihenabstand_m As Double
