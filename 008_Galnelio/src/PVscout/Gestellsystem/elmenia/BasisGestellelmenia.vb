@@ -15,6 +15,22 @@ Namespace PVscout.Gestellsystem.elmenia
     Public MustInherit Class BasisGestellelmenia
         Implements Galnelio.Interface.Gestellsystem.IGestellsystem, System.IEquatable(Of Object)
 
+        ''' <summary>
+        ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' Kopie: alle Werte der Basis aus der Vorlage, auch Holzschraube und HolzschraubeAktiv.
+        ''' </summary>
+        Protected Sub New(ByVal p_Vorlage As BasisGestellelmenia)
+            Me.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.GelaendeKategorie, p_Vorlage.Windlastzone, p_Vorlage.Schneelastzone, p_Vorlage.VerfeinerungGelaendekategorie, p_Vorlage.Dachneigung_Grad, p_Vorlage.Klemmsystem, p_Vorlage.Schienenlaenge_mm, p_Vorlage.Dehnungsfuge)
+            Me.Holzschraube = p_Vorlage.Holzschraube
+            Me.HolzschraubeAktiv = p_Vorlage.HolzschraubeAktiv
+        End Sub
+
+
 #Region "Klassenvariablen"
 
         Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL As String = "Befestigungsmittel"

@@ -6,6 +6,29 @@ Partial Public Class EinlagigTrapez
     Inherits BasisGestellelmenia
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.elmenia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Schienentyp As Global.elmenia.Typ.Schienentyp, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Klemmsystem As Global.elmenia.Typ.Klemmsystem, ByVal p_TrapezAktiv As Boolean, ByVal p_MaterialArt As Galnelio.Typ.Materialart, ByVal p_MaterialDicke_mm As Double, ByVal p_Schienenlaenge_mm As Double, ByVal p_Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, Nothing, Nothing, Nothing, Nothing, p_Dachneigung_Grad, p_Klemmsystem, p_Schienenlaenge_mm, p_Dehnungsfuge)
+        m_Schienentyp = p_Schienentyp
+        m_Dachkonstruktion = p_Dachkonstruktion
+        m_TrapezAktiv = p_TrapezAktiv
+        m_MaterialArt = p_MaterialArt
+        m_MaterialDicke_mm = p_MaterialDicke_mm
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As EinlagigTrapez)
+        MyBase.New(p_Vorlage)
+        m_Schienentyp = p_Vorlage.m_Schienentyp
+        m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+        m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        m_MaterialArt = p_Vorlage.m_MaterialArt
+        m_MaterialDicke_mm = p_Vorlage.m_MaterialDicke_mm
+    End Sub
+
+
 
 #Region "Felder"
 

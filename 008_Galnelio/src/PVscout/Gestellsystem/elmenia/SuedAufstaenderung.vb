@@ -4,6 +4,23 @@ Namespace PVscout.Gestellsystem.elmenia
     Partial Public Class SuedAufstaenderung
         Inherits BasisGestellelmenia
         Implements IEindimensionalesGestellsystem
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.elmenia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_GelaendeKategorie As Galnelio.Standort.Typ.Gelaendekategorie, ByVal p_Windlastzone As Galnelio.Standort.Typ.Windlastzone, ByVal p_Schneelastzone As Galnelio.Standort.Typ.Schneelastzone, ByVal p_GelaendekategorieVerfeinerung As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Klemmsystem As Global.elmenia.Typ.Klemmsystem, ByVal p_AufstaenderungsWinkel As Integer, ByVal p_BautenschutzAlu As Boolean, ByVal p_Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_GelaendeKategorie, p_Windlastzone, p_Schneelastzone, p_GelaendekategorieVerfeinerung, p_Dachneigung_Grad, p_Klemmsystem, 0, p_Dehnungsfuge)
+            m_AufstaenderungsWinkel = p_AufstaenderungsWinkel
+            m_BautenschutzAlu = p_BautenschutzAlu
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As SuedAufstaenderung)
+            MyBase.New(p_Vorlage)
+            m_AufstaenderungsWinkel = p_Vorlage.m_AufstaenderungsWinkel
+            m_BautenschutzAlu = p_Vorlage.m_BautenschutzAlu
+        End Sub
+
         Private m_AufstaenderungsWinkel As Integer
         Private m_BautenschutzAlu As Boolean
 

@@ -3,6 +3,31 @@ Partial Public Class Zweilagig
     Inherits BasisGestellelmenia
     Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.elmenia.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Klemmsystem As Global.elmenia.Typ.Klemmsystem, ByVal p_ModulTraegerschienentyp As Global.elmenia.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.elmenia.Typ.Schienentyp, ByVal p_TrapezAktiv As Boolean, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Schienenlaenge_mm As Double, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_gestellBelegung As Galnelio.Typ.GestellBelegung, ByVal p_Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, Nothing, Nothing, Nothing, Nothing, p_Dachneigung_Grad, p_Klemmsystem, p_Schienenlaenge_mm, p_Dehnungsfuge)
+        m_ModulTraegerschienentyp = p_ModulTraegerschienentyp
+        m_GrundTraegerschienentyp = p_GrundTraegerschienentyp
+        m_TrapezAktiv = p_TrapezAktiv
+        m_Dachkonstruktion = p_Dachkonstruktion
+        m_Dacheindeckung = p_Dacheindeckung
+        m_gestellBelegung = p_gestellBelegung
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As Zweilagig)
+        MyBase.New(p_Vorlage)
+        m_ModulTraegerschienentyp = p_Vorlage.m_ModulTraegerschienentyp
+        m_GrundTraegerschienentyp = p_Vorlage.m_GrundTraegerschienentyp
+        m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+        m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        m_Dacheindeckung = p_Vorlage.m_Dacheindeckung
+        m_gestellBelegung = p_Vorlage.m_gestellBelegung
+    End Sub
+
+
 #Region "-----Felder-----"
 
     Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.033D
@@ -74,6 +99,7 @@ Partial Public Class Zweilagig
         End Set
     End Property
     Dim m_Dacheindeckung As Galnelio.Typ.Dacheindeckung
+    Private m_gestellBelegung As Galnelio.Typ.GestellBelegung
 
     Public Property GestellBelegung As Galnelio.Typ.GestellBelegung
         Get
