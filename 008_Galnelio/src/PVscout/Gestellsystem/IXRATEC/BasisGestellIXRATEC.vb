@@ -21,6 +21,20 @@ Namespace PVscout.Gestellsystem.IXRATEC
 	Public MustInherit Class BasisGestellIXRATEC
 		Implements Galnelio.Interface.Gestellsystem.IGestellsystem, System.IEquatable(Of Object)
 
+	    ''' <summary>
+	    ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+	    ''' </summary>
+	    Protected Sub New()
+	    End Sub
+
+	    ''' <summary>
+	    ''' Kopie: alle Werte der Basis aus der Vorlage.
+	    ''' </summary>
+	    Protected Sub New(ByVal p_Vorlage As BasisGestellIXRATEC)
+	        Me.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.EloxierteKlemmenVerwenden, p_Vorlage.Holzschraube, p_Vorlage.HolzschraubeAktiv)
+	    End Sub
+
+
 		Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL As String = "Befestigungsmittel"
 		Protected Const c_XML_ELEMENT_MODUL As String = "Modul"
 		Protected Const c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2 As String = "Winddruck_kN_pro_m2"

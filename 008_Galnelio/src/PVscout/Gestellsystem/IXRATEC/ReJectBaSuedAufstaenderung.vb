@@ -12,6 +12,23 @@ Namespace PVscout.Gestellsystem.IXRATEC
 Partial Public Class ReJectBaSuedAufstaenderung
     Inherits BasisGestellIXRATEC
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.IXRATEC.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Holzschraube As Global.IXRATEC.Artikel.Schraube, ByVal p_HolzschraubeAktiv As Boolean, ByVal p_Aufstaenderungswinkel_Grad As Integer, ByVal p_SonnenEinfallswinkel_Grad As Integer)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube, p_HolzschraubeAktiv)
+        m_ReJectBaSuedAufstaenderungsWinkel = p_Aufstaenderungswinkel_Grad
+        m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As ReJectBaSuedAufstaenderung)
+        MyBase.New(p_Vorlage)
+        m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+        m_ReJectBaSuedAufstaenderungsWinkel = p_Vorlage.m_ReJectBaSuedAufstaenderungsWinkel
+    End Sub
+
     Private m_SonnenEinfallswinkel_Grad As Integer
     Private m_ReJectBaSuedAufstaenderungsWinkel As Decimal
 

@@ -8,6 +8,29 @@ Namespace PVscout.Gestellsystem.IXRATEC
     Partial Public Class ReLayEinlagig
         Inherits BasisGestellIXRATEC
         Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.IXRATEC.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Schienentyp As Global.IXRATEC.Typ.Schienentyp, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Klemmsystem As Global.IXRATEC.Typ.Klemmsystem, ByVal p_Holzschraube As Global.IXRATEC.Artikel.Schraube, ByVal p_HolzschraubeAktiv As Boolean, ByVal p_TrapezAktiv As Boolean, ByVal p_MaterialArt As Galnelio.Typ.Materialart)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube, p_HolzschraubeAktiv)
+            m_Schienentyp = p_Schienentyp
+            m_Dachkonstruktion = p_Dachkonstruktion
+            m_Klemmsystem = p_Klemmsystem
+            m_TrapezAktiv = p_TrapezAktiv
+            m_MaterialArt = p_MaterialArt
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As ReLayEinlagig)
+            MyBase.New(p_Vorlage)
+            m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+            m_Klemmsystem = p_Vorlage.m_Klemmsystem
+            m_MaterialArt = p_Vorlage.m_MaterialArt
+            m_Schienentyp = p_Vorlage.m_Schienentyp
+            m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        End Sub
+
         Private m_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
         Private m_Klemmsystem As Global.IXRATEC.Typ.Klemmsystem
         Private m_MaterialArt As Galnelio.Typ.Materialart
