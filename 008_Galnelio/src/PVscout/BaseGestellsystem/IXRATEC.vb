@@ -460,7 +460,7 @@ Public Class IXRATEC
     ''' The ByRef r_bill of the public overloads stays as passed, and callers must use what is
     ''' returned.
     ''' </summary>
-    Private Function berechneStueckliste(ByVal r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_FeldID As Integer, ByVal r_bill As BillOfMaterials) As BillOfMaterials
+    Private Overloads Function berechneStueckliste(ByVal r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_FeldID As Integer, ByVal r_bill As BillOfMaterials) As BillOfMaterials
 
         If r_bill Is Nothing Then
             r_bill = New BillOfMaterials()

@@ -215,7 +215,7 @@ Namespace PVscout.BaseGestellsystem
         ''' the caller only through the return value, not through the public overloads' ByRef
         ''' argument.
         ''' </summary>
-        Private Function berechneStueckliste(r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, _
+        Private Overloads Function berechneStueckliste(r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, _
                                      p_FeldID As Integer, _
                                      r_bill As BillOfMaterials) As BillOfMaterials
 

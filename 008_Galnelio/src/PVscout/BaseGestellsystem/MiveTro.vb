@@ -406,7 +406,7 @@ Namespace PVscout.BaseGestellsystem
         ''' </summary>
         ''' <param name="r_DatenDachzeichnung">Aktuelle Dachdaten.</param>
         ''' <param name="p_FeldID">ID des Feldes.</param>
-        Private Function berechneStueckliste(ByVal r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_FeldID As Integer, ByVal r_bill As Galnelio.Stueckliste.BillOfMaterials) As Galnelio.Stueckliste.BillOfMaterials
+        Private Overloads Function berechneStueckliste(ByVal r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_FeldID As Integer, ByVal r_bill As Galnelio.Stueckliste.BillOfMaterials) As Galnelio.Stueckliste.BillOfMaterials
 
             ' r_bill is passed ByVal here, so a bill created on this line reaches the caller only
             ' through the return value.

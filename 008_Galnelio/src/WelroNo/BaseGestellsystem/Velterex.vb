@@ -819,7 +819,7 @@ Partial Public Class Velterex
     ''' <param name="p_FeldID">ID der Feldes des Daches in der Kombinationsliste für verschiedene Module.</param>
     ''' <param name="r_bill">Stückliste wird mit weiteren Positionen aufgefüllt.</param>
     ''' <returns>BillofMaterial einer Dachfläche.</returns>
-    Public Function berechneStueckliste(ByRef r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, _
+    Public Overloads Function berechneStueckliste(ByRef r_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung, _
                                         ByVal p_FeldID As Integer, _
                                         ByRef r_bill As Galnelio.Stueckliste.BillOfMaterials) _
                                             As Galnelio.Stueckliste.BillOfMaterials

@@ -301,7 +301,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         ''' teilt die liste aller pv_generator-einheiten in zusammenhängende mehrheiten auf
         ''' und liefert je zusammenhängendem feld ein statisches modulfeld zurück.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder(pvGeneratorEinheiten As ICollection(Of GeneratorEinheitAluGrid100Control),
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(pvGeneratorEinheiten As ICollection(Of GeneratorEinheitAluGrid100Control),
                                                             p_AbstandHorizontal_mm As Double,
                                                             p_AbstandVertikal_mm As Double,
                                                             ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
