@@ -12,6 +12,26 @@ Partial Public Class AufstaenderungOstWest
     Inherits BasisGestellMiveTro
 
     Implements IEindimensionalesGestellsystem
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.MiveTro.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Holzschraube As Global.MiveTro.Artikel.Schraube, ByVal p_HolzschraubeAktiv As Boolean, ByVal p_jedeXteDk As Integer, ByVal p_AufstaenderungWinkel As Integer, ByVal p_SonnenEinfallswinkel_Grad As Integer, ByVal p_Bautenschutz As Global.MiveTro.Typ.Bautenschutz, ByVal p_BreiteRevisionsgang_mm As Double)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube, p_HolzschraubeAktiv, p_jedeXteDk, p_Bautenschutz)
+        m_AufstaenderungWinkel = p_AufstaenderungWinkel
+        m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+        m_BreiteRevisionsgang_mm = p_BreiteRevisionsgang_mm
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As AufstaenderungOstWest)
+        MyBase.New(p_Vorlage)
+        m_AufstaenderungWinkel = p_Vorlage.m_AufstaenderungWinkel
+        m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+        m_BreiteRevisionsgang_mm = p_Vorlage.m_BreiteRevisionsgang_mm
+    End Sub
+
+
     Private m_SonnenEinfallswinkel_Grad As Integer
     Private m_AufstaenderungWinkel As Integer
     Private m_BreiteRevisionsgang_mm As Double

@@ -13,6 +13,27 @@ Namespace PVscout.Gestellsystem.MiveTro
         Inherits BasisGestellMiveTro
         Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.MiveTro.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_ModulTraegerschienentyp As Global.MiveTro.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.MiveTro.Typ.Schienentyp, ByVal p_Klemmsystem As Global.MiveTro.Typ.Klemmsystem, ByVal p_Holzschraube As Global.MiveTro.Artikel.Schraube, ByVal p_HolzschraubeAktiv As Boolean, ByVal p_TrapezAktiv As Boolean, ByVal p_jedeXteDk As Integer)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube, p_HolzschraubeAktiv, p_jedeXteDk, Nothing)
+            Me.ModulTraegerschienentyp = p_ModulTraegerschienentyp
+            Me.GrundTraegerschienentyp = p_GrundTraegerschienentyp
+            Me.Klemmsystem = p_Klemmsystem
+            Me.TrapezAktiv = p_TrapezAktiv
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As ZweilagigesKlemmsystem)
+            MyBase.New(p_Vorlage)
+            Me.ModulTraegerschienentyp = p_Vorlage.Me.ModulTraegerschienentyp
+            Me.GrundTraegerschienentyp = p_Vorlage.Me.GrundTraegerschienentyp
+            Me.Klemmsystem = p_Vorlage.Me.Klemmsystem
+            Me.TrapezAktiv = p_Vorlage.Me.TrapezAktiv
+        End Sub
+
+
 #Region "Private Const"
 
 

@@ -4,6 +4,25 @@ Namespace PVscout.Gestellsystem.MiveTro
 Partial Public Class Aufstaenderung
     Inherits BasisGestellMiveTro
     Implements IEindimensionalesGestellsystem
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.MiveTro.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Holzschraube As Global.MiveTro.Artikel.Schraube, ByVal p_HolzschraubeAktiv As Boolean, ByVal p_jedeXteDk As Integer, ByVal p_AufstaenderungsWinkel As Integer, ByVal p_SonnenEinfallswinkel_Grad As Integer, ByVal p_SeitenblechVerwenden As Boolean, ByVal p_Bautenschutz As Global.MiveTro.Typ.Bautenschutz)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube, p_HolzschraubeAktiv, p_jedeXteDk, p_Bautenschutz)
+        m_AufstaenderungsWinkel = p_AufstaenderungsWinkel
+        m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+        m_SeitenblechVerwenden = p_SeitenblechVerwenden
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As Aufstaenderung)
+        MyBase.New(p_Vorlage)
+        m_AufstaenderungsWinkel = p_Vorlage.m_AufstaenderungsWinkel
+        m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+        m_SeitenblechVerwenden = p_Vorlage.m_SeitenblechVerwenden
+    End Sub
+
     Private m_SonnenEinfallswinkel_Grad As Integer
     Private m_AufstaenderungsWinkel As Decimal
     Private m_SeitenblechVerwenden As Boolean

@@ -11,6 +11,20 @@ Namespace PVscout.Gestellsystem.MiveTro
 	'Basisklasse für alle MiveTro - Gestellkomponenten
 	Public MustInherit Class BasisGestellMiveTro
 		Implements IGestellsystem, IEquatable(Of Object)
+
+	    ''' <summary>
+	    ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+	    ''' </summary>
+	    Protected Sub New()
+	    End Sub
+
+	    ''' <summary>
+	    ''' Kopie: alle Werte der Basis aus der Vorlage.
+	    ''' </summary>
+	    Protected Sub New(ByVal p_Vorlage As BasisGestellMiveTro)
+	        Me.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.EloxierteKlemmenVerwenden, p_Vorlage.Holzschraube, p_Vorlage.HolzschraubeAktiv, p_Vorlage.jedeXteDk, p_Vorlage.Bautenschutz)
+	    End Sub
+
 		'Tags für die XML - Serialisation
 		Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL As String = "Befestigungsmittel"
 		''' <summary>
