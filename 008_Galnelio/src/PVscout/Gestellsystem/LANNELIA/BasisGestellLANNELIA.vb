@@ -10,6 +10,20 @@ Namespace PVscout.Gestellsystem.LANNELIA
         Implements Galnelio.Interface.Gestellsystem.IGestellsystem
         Implements IEquatable(Of Object)
 
+        ''' <summary>
+        ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' Kopie: alle Werte der Basis aus der Vorlage.
+        ''' </summary>
+        Protected Sub New(ByVal p_Vorlage As BasisGestellLANNELIA)
+            Me.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.EloxierteKlemmenVerwenden, p_Vorlage.Holzschraube)
+        End Sub
+
+
 #Region "Konstanten"
 
         Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL As String = "Befestigungsmittel"

@@ -10,6 +10,27 @@ Namespace PVscout.Gestellsystem.LANNELIA
         Inherits BasisGestellLANNELIA
         Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.LANNELIA.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Schienentyp As Global.LANNELIA.Typ.Schienentyp, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Klemmsystem As Global.LANNELIA.Typ.Klemmsystem, ByVal p_Holzschraube As Global.LANNELIA.Artikel.Schraube, ByVal p_TrapezAktiv As Boolean)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube)
+            m_Schienentyp = p_Schienentyp
+            m_Dachkonstruktion = p_Dachkonstruktion
+            m_Klemmsystem = p_Klemmsystem
+            m_TrapezAktiv = p_TrapezAktiv
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As EinlagigesKlemmsystem)
+            MyBase.New(p_Vorlage)
+            m_Schienentyp = p_Vorlage.m_Schienentyp
+            m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+            m_Klemmsystem = p_Vorlage.m_Klemmsystem
+            m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        End Sub
+
+
         Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.03D
         Private Const c_MAX_SCHIENENLAENGE_M As Decimal = 20D
         Private Const c_MIN_SCHIENENLAENGE_M As Decimal = 0.3D

@@ -27,6 +27,25 @@ Namespace PVscout.Gestellsystem.LANNELIA
 		Inherits PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA
 		Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
 
+	    Public Sub New()
+	        MyBase.New()
+	    End Sub
+
+	    Public Sub New(ByVal p_Befestigungsmittel As Global.LANNELIA.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_ModulTraegerschienentyp As Global.LANNELIA.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.LANNELIA.Typ.Schienentyp, ByVal p_Klemmsystem As Global.LANNELIA.Typ.Klemmsystem, ByVal p_Holzschraube As Global.LANNELIA.Artikel.Schraube)
+	        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_Holzschraube)
+	        Me.ModulTraegerschienentyp = p_ModulTraegerschienentyp
+	        Me.GrundTraegerschienentyp = p_GrundTraegerschienentyp
+	        Me.Klemmsystem = p_Klemmsystem
+	    End Sub
+
+	    Public Sub New(ByVal p_Vorlage As ZweilagigesKlemmsystem)
+	        MyBase.New(p_Vorlage)
+	        Me.ModulTraegerschienentyp = p_Vorlage.Me.ModulTraegerschienentyp
+	        Me.GrundTraegerschienentyp = p_Vorlage.Me.GrundTraegerschienentyp
+	        Me.Klemmsystem = p_Vorlage.Me.Klemmsystem
+	    End Sub
+
+
 
 #Region "Felder"
 
