@@ -13,6 +13,14 @@ Public MustInherit Class BasisGestellRallaTix
     Implements IGestellsystem, System.IEquatable(Of Object)
 
     ''' <summary>
+    ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+    ''' </summary>
+    Protected Sub New()
+        MyBase.New()
+    End Sub
+
+
+    ''' <summary>
     ''' These names and the Typ attribute make up the saved file format. Changing any of them makes
     ''' existing files unreadable.
     ''' </summary>

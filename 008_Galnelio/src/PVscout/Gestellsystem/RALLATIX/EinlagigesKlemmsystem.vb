@@ -8,6 +8,27 @@ Namespace PVscout.Gestellsystem.RALLATIX
 		Inherits BasisGestellRallaTix
 		Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+	    Public Sub New()
+	        MyBase.New()
+	    End Sub
+
+	    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Schienentyp As Global.RALLATIX.Typ.Schienentyp, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_Klemmsystem As Global.RALLATIX.Typ.Klemmsystem, ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean, ByVal p_TrapezAktiv As Boolean)
+	        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_HammerkopfSchraubeZwischenBFMundSchiene)
+	        m_Schienentyp = p_Schienentyp
+	        m_Dachkonstruktion = p_Dachkonstruktion
+	        m_Klemmsystem = p_Klemmsystem
+	        m_TrapezAktiv = p_TrapezAktiv
+	    End Sub
+
+	    Public Sub New(ByVal p_Vorlage As EinlagigesKlemmsystem)
+	        MyBase.New(CType(p_Vorlage.Befestigungsmittel, Global.RALLATIX.Artikel.Haken), p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.EloxierteKlemmenVerwenden, p_Vorlage.HammerkopfSchraubeZwischenBFMundSchiene)
+	        m_Schienentyp = p_Vorlage.m_Schienentyp
+	        m_Dachkonstruktion = p_Vorlage.m_Dachkonstruktion
+	        m_Klemmsystem = p_Vorlage.m_Klemmsystem
+	        m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+	    End Sub
+
+
 #Region "Boilerplate"
 
 		''' <summary>

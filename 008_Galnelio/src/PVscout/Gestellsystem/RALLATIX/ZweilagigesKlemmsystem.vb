@@ -12,6 +12,25 @@ Partial Public Class ZweilagigesKlemmsystem
     Inherits BasisGestellRallaTix
     Implements IZweidimensionalesGestell
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_ModulTraegerschienentyp As Global.RALLATIX.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.RALLATIX.Typ.Schienentyp, ByVal p_Klemmsystem As Global.RALLATIX.Typ.Klemmsystem, ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean)
+        MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_HammerkopfSchraubeZwischenBFMundSchiene)
+        m_ModulTraegerschienentyp = p_ModulTraegerschienentyp
+        m_GrundTraegerschienentyp = p_GrundTraegerschienentyp
+        m_Klemmsystem = p_Klemmsystem
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As ZweilagigesKlemmsystem)
+        MyBase.New(CType(p_Vorlage.Befestigungsmittel, Global.RALLATIX.Artikel.Haken), p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.EloxierteKlemmenVerwenden, p_Vorlage.HammerkopfSchraubeZwischenBFMundSchiene)
+        m_ModulTraegerschienentyp = p_Vorlage.m_ModulTraegerschienentyp
+        m_GrundTraegerschienentyp = p_Vorlage.m_GrundTraegerschienentyp
+        m_Klemmsystem = p_Vorlage.m_Klemmsystem
+    End Sub
+
+
     Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.033D
     Private Const c_MITTELKLEMMASTAND_M As Decimal = 0.02D
     Private Const c_MAX_SCHIENENLAENGE_M As Decimal = 20D
