@@ -149,6 +149,25 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die vom Anwender gewählten Zonen der Standortmaske: die Zonen des Projekts.</summary>
+    Public Property BenutzerWindlastzone() As Galnelio.Standort.Typ.Windlastzone
+        Get
+            Return Windlastzone
+        End Get
+        Set(value As Galnelio.Standort.Typ.Windlastzone)
+            Windlastzone = value
+        End Set
+    End Property
+
+    Public Property BenutzerSchneelastzone() As Galnelio.Standort.Typ.Schneelastzone
+        Get
+            Return Schneelastzone
+        End Get
+        Set(value As Galnelio.Standort.Typ.Schneelastzone)
+            Schneelastzone = value
+        End Set
+    End Property
+
     Public Property Tiefland() As Boolean
         Get
             Return NorddeutschesTiefland
@@ -230,7 +249,7 @@ Partial Public Class Projekt
     End Function
 
     ''' <summary>Die Stückliste des Projekts über Dach und Feld (-1: alle), wie getGesamteStueckliste.</summary>
-    Public Function GetBillOfMaterials(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As Galnelio.Stueckliste.BillOfMaterials
+    Public Function GetBillOfMaterials(Optional ByVal p_DachID As Integer = -1, Optional ByVal p_FeldID As Integer = -1, Optional ByVal p_NeuBerechnen As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
         Return getGesamteStueckliste(p_DachID, p_FeldID, p_NeuBerechnen)
     End Function
 

@@ -101,7 +101,7 @@ Partial Class UserStandort
     End Function
 
 
-    Public Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Controls.IReloadable.getDescription
+    Public Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
         Return Galnelio.Controls.StatusMonitor.Message.DESCSTANDORT
     End Function
 

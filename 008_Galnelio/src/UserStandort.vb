@@ -62,7 +62,7 @@ Partial Public Class UserStandort
     ''' Es gibt Regler, die sofort die Werte integriert sehen wollen.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub SaveMe() Implements IControlUserMainFrame.SaveMe
+    Public Sub SaveMe() Implements IReloadable.SaveMe
         ' Sets the flag so that raiseBenutzerHNN, called below, acts as a user-triggered step. It
         ' is cleared again at the end of SaveMe.
         m_raiseBenutzerHnn = True
@@ -86,7 +86,7 @@ Partial Public Class UserStandort
     ''' Die Werte auf den Standardwert zurücksetzen
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub ResetMe() Implements IControlUserMainFrame.ResetMe
+    Public Sub ResetMe() Implements IReloadable.ResetMe
 
         RaiseEvent StandortdatenHolen(Me, AddressOf schreibeWerteAufGUI)
 

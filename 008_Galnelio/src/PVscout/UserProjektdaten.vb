@@ -1,4 +1,4 @@
-Namespace PVscout
+Namespace Global
 
     Partial Public Class UserProjektdaten
         Inherits Galnelio.UserControl

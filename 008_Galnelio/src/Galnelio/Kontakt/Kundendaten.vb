@@ -315,5 +315,22 @@ Namespace Galnelio.Kontakt
 
 #End Region
 
+        ''' <summary>Name, Straße, Postleitzahl und Ort des Kunden, wie ModPVscout sie für einen Ansprechpartner liest.</summary>
+        Public Function getName() As String
+            Return Me.Name
+        End Function
+
+        Public Function getStreet() As String
+            Return Me.Strasse
+        End Function
+
+        Public Function getPostalcode() As String
+            Return Me.Postleitzahl
+        End Function
+
+        Public Function getLocation() As String
+            Return Me.Ort
+        End Function
+
     End Class
 End Namespace
