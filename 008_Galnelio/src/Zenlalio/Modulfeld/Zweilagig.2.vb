@@ -16,11 +16,11 @@ Namespace Zenlalio.Modulfeld
                 ' covering, the sheet-metal layout wins even on a rafter roof. The list is rebuilt
                 ' on every access.
                 If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
                 End If
 
-                If DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-                    Return getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+                If DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+                    Return getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
                 End If
 
                 Return getHorizontaleDk()
@@ -64,7 +64,7 @@ Namespace Zenlalio.Modulfeld
                     Return True
                 End If
 
-                If Gestellsystem.Dachkonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+                If Gestellsystem.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return True
                 End If
 
@@ -91,7 +91,7 @@ Namespace Zenlalio.Modulfeld
                 Dim ModulReihe As ModulReihe
                 Dim ModulSpalte As ModulSpalte
 
-                If Querrichtung Then
+                If Gestellsystem.Querrichtung Then
                     For Each Reihe As List(Of ModulReihe) In ModulReihenVonOben.Values
                         For Each ModulReihe In Reihe
                             ' A row of n modules has n-1 joints, each needing one clamp on each of
@@ -164,12 +164,12 @@ Namespace Zenlalio.Modulfeld
                 End If
 
                 'Für geschraubte Mittelklemme
-                If Querrichtung AndAlso istAngeschraubt Then
+                If Gestellsystem.Querrichtung AndAlso istAngeschraubt Then
                     For Each Modul As PVModul In PvModule
                         If Modul.istEndmodulFuerAnzahlModulHalter Then Continue For
                         Anzahl += 1
                     Next
-                ElseIf Not Querrichtung AndAlso Not istAngeschraubt Then
+                ElseIf Not Gestellsystem.Querrichtung AndAlso Not istAngeschraubt Then
                     For Each Modul As PVModul In PvModule
                         If Modul.istEndmodulFuerAnzahlModulHalter Then Continue For
                         Anzahl += 1
@@ -205,10 +205,10 @@ Namespace Zenlalio.Modulfeld
         Public Sub setzeSchienenMontageSchiene(ByRef Schienen As List(Of Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)),
                                                ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of ModulReihe)),
                                                ByVal EndklemmAbstand_m As Decimal, ByVal Schienenbreite_m As Decimal, ByVal skalierungsFaktor As Single,
-                                               ByVal RoofElemente As Dachzeichnung.RoofElemente, ByVal schienenrichtung_quer As Boolean,
+                                               ByVal RoofElemente As Galnelio.Dachzeichnung.RoofElemente, ByVal schienenrichtung_quer As Boolean,
                                                ByVal p_toleranz_m As Decimal, ByVal p_SchienenEinrueckungProzent As Double)
             Dim keys As List(Of Double)
-            Dim Schienenposition As New Dictionary(Of Double, List(Of Dachzeichnung.Strecke))
+            Dim Schienenposition As New Dictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
             Dim i As Integer
             Dim modulReihenStaerke_mm, rail1_y, rail2_y, schienenlaenge_mm As Double
             Dim modulreihe As ModulReihe
@@ -216,7 +216,7 @@ Namespace Zenlalio.Modulfeld
             Dim ueberstandX_mm As Double
             Dim rail1_x_links As Double
             Dim rail1_x_rechts As Double
-            Dim schienenstrecke As Dachzeichnung.Strecke
+            Dim schienenstrecke As Galnelio.Dachzeichnung.Strecke
 
             Dim modulspalte As ModulSpalte
             Dim modulspaltenStaerke_mm, schienenlaenge_quer_mm, rail1_q, rail2_q As Double
@@ -248,24 +248,24 @@ Namespace Zenlalio.Modulfeld
                         ' share one list, so their segments go together into the expansion-joint
                         ' split. Rows differing by a fraction of a millimetre stay separate.
                         If Not Schienenposition.ContainsKey(rail1_y) Then
-                            Schienenposition.Add(rail1_y, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail1_y, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
                         Schienenposition(rail1_y).Add(schienenstrecke)
 
                         If Not Schienenposition.ContainsKey(rail2_y) Then
-                            Schienenposition.Add(rail2_y, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail2_y, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_x_links, rail1_x_rechts)
                         Schienenposition(rail2_y).Add(schienenstrecke)
                     Next
                 Next
                 '!!!!!!!!!!!!!!!!!! Elementreihen zusammenfügen
-                For Each STRECKE As KeyValuePair(Of Double, List(Of Dachzeichnung.Strecke)) In Schienenposition
+                For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
                     ' All segments at one position are passed together, so rails are split at the
                     ' configured expansion joint as one line.
-                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
+                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer, Galnelio.Dachzeichnung.enumArtDerSchiene.Montageschiene))
                 Next
             Else
                 '================================================ Schiene in Hochrichtung================================================
@@ -286,23 +286,23 @@ Namespace Zenlalio.Modulfeld
                         rail2_y = rail1_y + schienenlaenge_mm
 
                         If Not Schienenposition.ContainsKey(rail1_q) Then
-                            Schienenposition.Add(rail1_q, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail1_q, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_y, rail2_y)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_y, rail2_y)
                         Schienenposition(rail1_q).Add(schienenstrecke)
 
                         If Not Schienenposition.ContainsKey(rail2_q) Then
-                            Schienenposition.Add(rail2_q, New List(Of Dachzeichnung.Strecke))
+                            Schienenposition.Add(rail2_q, New List(Of Galnelio.Dachzeichnung.Strecke))
                         End If
 
-                        schienenstrecke = New Dachzeichnung.Strecke(rail1_y, rail2_y)
+                        schienenstrecke = New Galnelio.Dachzeichnung.Strecke(rail1_y, rail2_y)
                         Schienenposition(rail2_q).Add(schienenstrecke)
                     Next
                 Next
                 '!!!!!!!!!!!!!!!!!! Elementreihen zusammenfügen
-                For Each STRECKE As KeyValuePair(Of Double, List(Of Dachzeichnung.Strecke)) In Schienenposition
-                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer))
+                For Each STRECKE As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In Schienenposition
+                    Schienen.AddRange(SchieneNachDehungsfugeBauen(STRECKE.Key, STRECKE.Value, Gestellsystem.Dehnungsfuge, Schienenbreite_m, skalierungsFaktor, RoofElemente, schienenrichtung_quer, Galnelio.Dachzeichnung.enumArtDerSchiene.Montageschiene))
                 Next
             End If
         End Sub
