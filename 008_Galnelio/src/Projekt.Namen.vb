@@ -84,6 +84,25 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Kombinationen zur Auswahl (KombinationListe) und die mit Speicher (KombinationListeMitAkku).</summary>
+    Public Property Kombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombinationListe = value
+        End Set
+    End Property
+
+    Public Property AkkuKombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListeMitAkku
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombinationListeMitAkku = value
+        End Set
+    End Property
+
     Public Property AuslegungsverhaeltnisManuell() As Boolean
         Get
             Return ManuellesAuslegungsveraheltnis
@@ -238,6 +257,18 @@ Partial Public Class Projekt
         Return Daecherliste
     End Function
 
+    Public ReadOnly Property DachListe() As DaecherListe
+        Get
+            Return Daecherliste
+        End Get
+    End Property
+
+    Public ReadOnly Property Stückliste() As Galnelio.Stueckliste.BillOfMaterialsListe
+        Get
+            Return StueckListe
+        End Get
+    End Property
+
     Public ReadOnly Property Stuecklisten() As Galnelio.Stueckliste.BillOfMaterialsListe
         Get
             Return StueckListe
@@ -290,6 +321,19 @@ Partial Public Class Projekt
             Return SchneelastAmBoden_Manuell
         End Get
     End Property
+
+#End Region
+
+#Region "Wirtschaftlichkeit"
+
+    ''' <summary>Die Wirtschaftlichkeitsdaten des Projekts (Wirtschaftlichkeit).</summary>
+    Public Function getWirtschaftlichkeit() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Return Wirtschaftlichkeit
+    End Function
+
+    Public Sub setWirtschaftlichkeit(ByVal p_Wirtschaftlichkeit As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
+        Wirtschaftlichkeit = p_Wirtschaftlichkeit
+    End Sub
 
 #End Region
 

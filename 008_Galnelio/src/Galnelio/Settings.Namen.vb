@@ -1,0 +1,116 @@
+Namespace Galnelio
+    ''' <summary>
+    ''' Die Einstellungen unter den Namen, unter denen ModPVscout, die Stückliste und die
+    ''' Modulauswahl sie lesen: jeder führt auf die gespeicherte Einstellung.
+    ''' </summary>
+    Partial Public Class Settings
+
+        ''' <summary>Das Standard-PV-Modul (DefaultPVM): bevorzugtes, vorgegebenes und zuletzt gewähltes Modul.</summary>
+        Public Function getBevorzugtesModul() As Galnelio.Artikel.PVModul
+            Return DefaultPVM
+        End Function
+
+        Public Function getDefaultModul() As Galnelio.Artikel.PVModul
+            Return DefaultPVM
+        End Function
+
+        Public ReadOnly Property PVModul As Galnelio.Artikel.PVModul
+            Get
+                Return DefaultPVM
+            End Get
+        End Property
+
+        Public ReadOnly Property LetztesPVModul As Galnelio.Artikel.PVModul
+            Get
+                Return DefaultPVM
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Prüfung der Phasenschieflast: mit dem von Hand gesetzten Höchstwert (kVA,
+        ''' getMaxSchieflast) oder, ohne ihn, mit den 4,6 kVA der Norm.
+        ''' </summary>
+        Public Function isSchieflastPruefungAktiv() As Boolean
+            Return MaximalePhasenSchieflastBeachten AndAlso MaximalePhasenSchieflastManuell
+        End Function
+
+        Public Function isSchieflast4600PruefungAktiv() As Boolean
+            Return MaximalePhasenSchieflastBeachten AndAlso Not MaximalePhasenSchieflastManuell
+        End Function
+
+        Public Function getMaxSchieflast() As Decimal
+            Return MaximalePhasenSchieflastManuellWert
+        End Function
+
+        ''' <summary>Der Standardstandort: Dateiname und ID, unter denen er gespeichert ist.</summary>
+        Public Function getStandortDefaultname() As String
+            Return DefaultStandortDateiName
+        End Function
+
+        Public Function getStandortDefaultDescription() As String
+            Return DefaultStandortID
+        End Function
+
+        Public Function getStandort(ByVal p_Standardwert As String) As String
+            If String.IsNullOrEmpty(DefaultStandortDateiName) Then Return p_Standardwert
+            Return DefaultStandortDateiName
+        End Function
+
+        ''' <summary>Der Ertrag in den Auslegungsalternativen zeigen (AuslegungsalternativenErtragZeigen).</summary>
+        Public ReadOnly Property zeigeSpezifischenErtrag As Boolean
+            Get
+                Return AuslegungsalternativenErtragZeigen
+            End Get
+        End Property
+
+        ''' <summary>Trennzeichen und Spalten des Stücklistenexports.</summary>
+        Public ReadOnly Property StandardTrennzeichenStueckliste As String
+            Get
+                Return StuecklistenExportSeperator
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte1 As String
+            Get
+                Return StuecklistenExportTextKeySpalte1
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte2 As String
+            Get
+                Return StuecklistenExportTextKeySpalte2
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte3 As String
+            Get
+                Return StuecklistenExportTextKeySpalte3
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte4 As String
+            Get
+                Return StuecklistenExportTextKeySpalte4
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte5 As String
+            Get
+                Return StuecklistenExportTextKeySpalte5
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte6 As String
+            Get
+                Return StuecklistenExportTextKeySpalte6
+            End Get
+        End Property
+
+        Public ReadOnly Property StuecklisteSpalte7 As String
+            Get
+                Return StuecklistenExportTextKeySpalte7
+            End Get
+        End Property
+
+    End Class
+End Namespace
