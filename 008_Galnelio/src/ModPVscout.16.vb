@@ -411,6 +411,91 @@ Partial Public Module ModPVscout
         Return p_Dach.RandRechts
     End Function
 
+    ''' <summary>Der Rahmen des Hauptfensters, in dem die Ansichten stehen.</summary>
+    Private Function GetMainFrame(ByVal p_Hauptdialog As FrmMain) As Galnelio.Controls.Navigation.UserMainFrame
+        Return p_Hauptdialog.MainFrame
+    End Function
+
+    ''' <summary>Die im Rahmen gewählte (aktive) Ansicht.</summary>
+    Private Function GetAktiveAnsicht(ByVal p_MainFrame As Galnelio.Controls.Navigation.UserMainFrame) As Object
+        Return p_MainFrame.SelectedElement
+    End Function
+
+    ''' <summary>
+    ''' Die Zeichnung einer Dachansicht, ihre Daten und ihre Zeichenfläche. Ohne Dachansicht (Nothing)
+    ''' ist auch das Ergebnis Nothing; die Aufrufe unten erhalten es so.
+    ''' </summary>
+    Private Function GetZeichnung(ByVal p_Ansicht As GUI.PVGenerator.UserDachZeichnung) As Galnelio.Dachzeichnung.UserRoofComplete
+        If p_Ansicht Is Nothing Then Return Nothing
+        Return p_Ansicht.Roof1
+    End Function
+
+    Private Function GetDaten(ByVal p_Zeichnung As Galnelio.Dachzeichnung.UserRoofComplete) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        If p_Zeichnung Is Nothing Then Return Nothing
+        Return p_Zeichnung.DatenZeichnung
+    End Function
+
+    Private Function GetZeichenflaeche(ByVal p_Zeichnung As Galnelio.Dachzeichnung.UserRoofComplete) As Galnelio.Dachzeichnung.RoofElemente
+        If p_Zeichnung Is Nothing Then Return Nothing
+        Return p_Zeichnung.RoofElemente
+    End Function
+
+    ''' <summary>Die Dachdaten des Projekts, die jeder Dachansicht zugrunde liegen: die des Hauptdachs.</summary>
+    Private Function GetGlobaleDachdaten() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Return TryCast(getHauptdach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+    End Function
+
+    Private Sub AktualisiereAnsicht(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.AktualisiereAnsicht()
+    End Sub
+
+    Private Function GetDachModus(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente) As Galnelio.Dachzeichnung.enumDachModus
+        If p_Zeichenflaeche Is Nothing Then Return Nothing
+        Return p_Zeichenflaeche.DachModus
+    End Function
+
+    Private Sub SetDachModus(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Modus As Galnelio.Dachzeichnung.enumDachModus)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.DachModus = p_Modus
+    End Sub
+
+    Private Sub ZeichneNeu(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.Neuzeichnen()
+    End Sub
+
+    ''' <summary>Die Ränder der Zeichenfläche in Zentimetern.</summary>
+    Private Sub SetRandOben(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Rand_cm As Single)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.RandOben_cm = p_Rand_cm
+    End Sub
+
+    Private Sub SetRandUnten(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Rand_cm As Single)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.RandUnten_cm = p_Rand_cm
+    End Sub
+
+    Private Sub SetRandLinks(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Rand_cm As Single)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.RandLinks_cm = p_Rand_cm
+    End Sub
+
+    Private Sub SetRandRechts(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Rand_cm As Single)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.RandRechts_cm = p_Rand_cm
+    End Sub
+
+    ''' <summary>Die Dachfläche der Dachdaten, in die Zeichenfläche der Zeichnung übernommen.</summary>
+    Private Function GetDachflaeche(ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Object
+        Return p_Dach.Dachflaeche
+    End Function
+
+    Private Sub SetDachflaeche(ByVal p_Zeichnung As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_Dachflaeche As Object)
+        If p_Zeichnung Is Nothing Then Return
+        p_Zeichnung.RoofElemente.Dachflaeche = p_Dachflaeche
+    End Sub
+
 #End Region
 
 End Module

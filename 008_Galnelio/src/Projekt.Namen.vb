@@ -324,6 +324,17 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Preiskalkulation"
+
+    ''' <summary>Der Zuschlag der Preiskalkulation in Prozent (Preiskalkulation_Aufschlag).</summary>
+    Public ReadOnly Property Preiskalkulation_Zuschlag() As Object
+        Get
+            Return Preiskalkulation_Aufschlag
+        End Get
+    End Property
+
+#End Region
+
 #Region "Wirtschaftlichkeit"
 
     ''' <summary>Die Wirtschaftlichkeitsdaten des Projekts (Wirtschaftlichkeit).</summary>

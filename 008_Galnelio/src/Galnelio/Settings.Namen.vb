@@ -112,5 +112,44 @@ Namespace Galnelio
             End Get
         End Property
 
+        ''' <summary>Der Proxy des Netzwerkdialogs: die gespeicherten Proxyeinstellungen; die Domäne nur gehalten.</summary>
+        Public Property WIN32_PROXY_Enabled As Boolean
+            Get
+                Return ProxyServerVerwenden
+            End Get
+            Set(value As Boolean)
+                ProxyServerVerwenden = value
+            End Set
+        End Property
+
+        Public Property WIN32_PROXY_Server As String
+            Get
+                Return ProxyServerAdresse
+            End Get
+            Set(value As String)
+                ProxyServerAdresse = value
+            End Set
+        End Property
+
+        Public Property WIN32_PROXY_User As String
+            Get
+                Return ProxyServerBenutzer
+            End Get
+            Set(value As String)
+                ProxyServerBenutzer = value
+            End Set
+        End Property
+
+        Public Property WIN32_PROXY_Password As String
+            Get
+                Return ProxyServerPasswort
+            End Get
+            Set(value As String)
+                ProxyServerPasswort = value
+            End Set
+        End Property
+
+        Public Property WIN32_PROXY_Domain As String
+
     End Class
 End Namespace

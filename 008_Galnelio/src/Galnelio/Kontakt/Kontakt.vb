@@ -457,5 +457,24 @@ Public Class Kontakt
 #End Region ' Daten
 
 
+    ''' <summary>Festnetz- und Mobilnummer unter den Namen der ERP-Übernahme (Telefon, Mobil).</summary>
+    Public Property TelefonFestnetz() As String
+        Get
+            Return Me.Telefon
+        End Get
+        Set(ByVal value As String)
+            Me.Telefon = value
+        End Set
+    End Property
+
+    Public Property TelefonMobil() As String
+        Get
+            Return Me.Mobil
+        End Get
+        Set(ByVal value As String)
+            Me.Mobil = value
+        End Set
+    End Property
+
 End Class
 End Namespace
