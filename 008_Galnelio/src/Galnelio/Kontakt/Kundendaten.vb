@@ -315,6 +315,55 @@ Namespace Galnelio.Kontakt
 
 #End Region
 
+        ''' <summary>Ein leerer Kunde (alle Angaben Nothing), wie ihn Copy und das Lesen anlegen.</summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Ein Kunde mit den Angaben des Kontakts (in dessen Reihenfolge), Kundennummer, Internet,
+        ''' vier Bankverbindungen, HRB, USt-ID, Beschreibung und Logo.
+        ''' </summary>
+        Public Sub New(ByVal p_Anrede As String, ByVal p_Titel As String, ByVal p_VorName As String, ByVal p_Name As String, ByVal p_Name2 As String,
+                       ByVal p_Strasse As String, ByVal p_Postleitzahl As String, ByVal p_Postfach As String, ByVal p_Ort As String, ByVal p_Land As String,
+                       ByVal p_Telefon As String, ByVal p_Fax As String, ByVal p_Mobil As String, ByVal p_Email As String,
+                       ByVal p_Kundennummer As String, ByVal p_Internet As String,
+                       ByVal p_Bankverbindung1 As String, ByVal p_Bankverbindung2 As String, ByVal p_Bankverbindung3 As String, ByVal p_Bankverbindung4 As String,
+                       ByVal p_HRB As String, ByVal p_UStID As String, ByVal p_Beschreibung As String, ByVal p_Logo As Bitmap)
+            MyBase.New(p_Anrede, p_Titel, p_VorName, p_Name, p_Name2, p_Strasse, p_Postleitzahl, p_Postfach, p_Ort, p_Land, p_Telefon, p_Fax, p_Mobil, p_Email)
+            m_Kundennummer = p_Kundennummer
+            m_Internet = p_Internet
+            m_Bankverbindung1 = p_Bankverbindung1
+            m_Bankverbindung2 = p_Bankverbindung2
+            m_Bankverbindung3 = p_Bankverbindung3
+            m_Bankverbindung4 = p_Bankverbindung4
+            m_HRB = p_HRB
+            m_UStID = p_UStID
+            m_Beschreibung = p_Beschreibung
+            m_Logo = p_Logo
+        End Sub
+
+        ''' <summary>
+        ''' Übernimmt die Angaben eines anderen Kunden in diesen (Kontakt und Kundenangaben); False,
+        ''' wenn es keinen gibt.
+        ''' </summary>
+        Public Function copyFrom(ByVal p_Kunde As Kundendaten) As Boolean
+            If p_Kunde Is Nothing Then Return False
+            Me.setKontakt(p_Kunde)
+            m_Kundennummer = p_Kunde.m_Kundennummer
+            m_Internet = p_Kunde.m_Internet
+            m_Bankverbindung1 = p_Kunde.m_Bankverbindung1
+            m_Bankverbindung2 = p_Kunde.m_Bankverbindung2
+            m_Bankverbindung3 = p_Kunde.m_Bankverbindung3
+            m_Bankverbindung4 = p_Kunde.m_Bankverbindung4
+            m_HRB = p_Kunde.m_HRB
+            m_UStID = p_Kunde.m_UStID
+            m_Logo = p_Kunde.m_Logo
+            m_Beschreibung = p_Kunde.m_Beschreibung
+            m_LandISO = p_Kunde.m_LandISO
+            Return True
+        End Function
+
         ''' <summary>Name, Straße, Postleitzahl und Ort des Kunden, wie ModPVscout sie für einen Ansprechpartner liest.</summary>
         Public Function getName() As String
             Return Me.Name
