@@ -220,4 +220,115 @@ Partial Public Module ModPVscout
         setzeSelektiertesDachID(p_DachID)
     End Sub
 
+#Region "AC-Anschlussplan: Sicherungen und Leitungen"
+
+    ''' <summary>The inverter item of the project's AC connection plan with the given number, or Nothing.</summary>
+    Private Function WechselrichterbySerialNo(ByVal p_Projekt As Projekt, ByVal p_WechselrichterID As Integer) As Galnelio.ACAnschlussPlan.ItemWechselrichter
+        If p_Projekt Is Nothing OrElse p_Projekt.ACAnschlussplan Is Nothing OrElse p_Projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem Is Nothing Then Return Nothing
+        Return p_Projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Find(Function(p_Item) p_Item.ID = p_WechselrichterID)
+    End Function
+
+    ''' <summary>The main line of the project's AC connection plan, whose fuses sit before (HV) and after (NZ) the meter.</summary>
+    Private Function Schutzbezeichnung(ByVal p_Projekt As Projekt) As Galnelio.ACAnschlussPlan.ItemHauptleitung
+        Return p_Projekt.ACAnschlussplan.Hauptleitung
+    End Function
+
+    ''' <summary>The meter feed line of the project's AC connection plan.</summary>
+    Private Function ZaehlerzuleitungSicherung(ByVal p_Projekt As Projekt) As Galnelio.ACAnschlussPlan.ItemZaehlerleitung
+        Return p_Projekt.ACAnschlussplan.Zaehlerleitung
+    End Function
+
+    Private Property SicherungTypWR(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemWechselrichter) As Galnelio.Typ.Sicherungstyp
+        Get
+            Return p_Item.SicherungArt
+        End Get
+        Set(ByVal value As Galnelio.Typ.Sicherungstyp)
+            p_Item.SicherungArt = value
+        End Set
+    End Property
+
+    Private Property SicherungStufeWR(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemWechselrichter) As Decimal
+        Get
+            Return p_Item.SicherungStufe
+        End Get
+        Set(ByVal value As Decimal)
+            p_Item.SicherungStufe = value
+        End Set
+    End Property
+
+    Private Property SicherungTypHV(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemHauptleitung) As Galnelio.Typ.Sicherungstyp
+        Get
+            Return p_Item.SicherungArtVorZaehler
+        End Get
+        Set(ByVal value As Galnelio.Typ.Sicherungstyp)
+            p_Item.SicherungArtVorZaehler = value
+        End Set
+    End Property
+
+    Private Property SicherungStufeHV(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemHauptleitung) As Decimal
+        Get
+            Return p_Item.SicherungStufeVorZaehler
+        End Get
+        Set(ByVal value As Decimal)
+            p_Item.SicherungStufeVorZaehler = value
+        End Set
+    End Property
+
+    Private Property SicherungTypNZ(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemHauptleitung) As Galnelio.Typ.Sicherungstyp
+        Get
+            Return p_Item.SicherungArtNachZaehler
+        End Get
+        Set(ByVal value As Galnelio.Typ.Sicherungstyp)
+            p_Item.SicherungArtNachZaehler = value
+        End Set
+    End Property
+
+    Private Property SicherungStufeNZ(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemHauptleitung) As Decimal
+        Get
+            Return p_Item.SicherungStufeNachZaehler
+        End Get
+        Set(ByVal value As Decimal)
+            p_Item.SicherungStufeNachZaehler = value
+        End Set
+    End Property
+
+    Private Property SicherungTypZaehler(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemZaehlerleitung) As Galnelio.Typ.Sicherungstyp
+        Get
+            Return p_Item.SicherungArt
+        End Get
+        Set(ByVal value As Galnelio.Typ.Sicherungstyp)
+            p_Item.SicherungArt = value
+        End Set
+    End Property
+
+    Private Property SicherungStufeZaehler(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemZaehlerleitung) As Decimal
+        Get
+            Return p_Item.SicherungStufe
+        End Get
+        Set(ByVal value As Decimal)
+            p_Item.SicherungStufe = value
+        End Set
+    End Property
+
+    Private Property ZaehlerzuleitungKabel(ByVal p_Item As Galnelio.ACAnschlussPlan.ItemZaehlerleitung) As Galnelio.Typ.Kabelmaterial
+        Get
+            Return p_Item.KabelMaterial
+        End Get
+        Set(ByVal value As Galnelio.Typ.Kabelmaterial)
+            p_Item.KabelMaterial = value
+        End Set
+    End Property
+
+    ''' <summary>Whether the project's AC connection plan has a grid and plant protection (NA-Schutz).</summary>
+    Private Property NASchutz(ByVal p_Projekt As Projekt) As Boolean
+        Get
+            Return p_Projekt.ACAnschlussplan.NASchutz
+        End Get
+        Set(ByVal value As Boolean)
+            p_Projekt.ACAnschlussplan.NASchutz = value
+        End Set
+    End Property
+
+#End Region
+
 End Module
