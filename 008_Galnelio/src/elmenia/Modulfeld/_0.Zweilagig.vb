@@ -76,7 +76,7 @@ Partial Public Class Zweilagig
 
     Public ReadOnly Property HakenProQm() As Double
         Get
-            Return Ermittel_Anzahl_der_Befestigungspunkte_theoretisch()
+            Return getHakenProQmTheoretisch()
         End Get
     End Property
 
@@ -90,7 +90,7 @@ Partial Public Class Zweilagig
                                                                                    GrundSchienen, _
                                                                                    ModultraegerSchienen, _
                                                                                    Roofelemente.GesamteDachkonstruktionAufDach, _
-                                                                                   Hochkant, _
+                                                                                   ModulausrichtungHochkant, _
                                                                                    AnzahlKonsoleProSpalte, _
                                                                                    DachKonstruktionen(0).Dehnungsfuge, _
                                                                                    Einstellungen.Aufstemmwinkel, _
@@ -119,7 +119,7 @@ Partial Public Class Zweilagig
         ' Module size comes in millimetres and is converted to metres, e.g. 1650 becomes 1.65.
         ' Portrait uses the length, landscape the width.
         modulMass = CDbl(AktuellesModul.Abmessungen.Laenge / 1000)
-        If Not Hochkant Then
+        If Not ModulausrichtungHochkant Then
             modulMass = CDbl(AktuellesModul.Abmessungen.Breite / 1000)
         End If
 
@@ -150,13 +150,13 @@ Partial Public Class Zweilagig
     ''' </summary>
     ''' <param name="p_Modul">Modul, welches als Bezugspunkt genutzt wird</param>
     ''' <param name="p_Richtung">Richtung, in welche die Module verlängert werden sollen</param>
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, _
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, _
                                               ByVal p_Richtung As Richtung)
         Dim modulFeld As Galnelio.Dachzeichnung.Controls.ModulField
         Dim inderModulneuModulVorhanden As Boolean
-        Dim referenzModule As List(Of PVModul)
-        Dim gegenueberModule As List(Of PVModul)
-        Dim neueModule As List(Of PVModul)
+        Dim referenzModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim gegenueberModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        Dim neueModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim indexModulfeld As Integer
 
         inderModulneuModulVorhanden = False
@@ -164,28 +164,28 @@ Partial Public Class Zweilagig
         ' Prüfen, ob das Modul bereits in diese Richtung verlängert wurde
         Select Case p_Richtung
             Case Richtung.LINKS
-                For Each pv As PVModul In nachLinksVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachLinksVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.RECHTS
-                For Each pv As PVModul In nachRechtsVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachRechtsVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.UNTEN
-                For Each pv As PVModul In nachUntenVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachUntenVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
                     End If
                 Next
             Case Richtung.OBEN
-                For Each pv As PVModul In nachObenVerlaengertePvms
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In nachObenVerlaengertePvms
                     If pv.ID = p_Modul.ID Then
                         inderModulneuModulVorhanden = True
                         Exit For
@@ -199,8 +199,8 @@ Partial Public Class Zweilagig
             Exit Sub
         End If
 
-        gegenueberModule = New List(Of PVModul)
-        referenzModule = New List(Of PVModul)
+        gegenueberModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        referenzModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         ' sich die Referenzmodule holen
         Roofelemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, _
@@ -208,11 +208,11 @@ Partial Public Class Zweilagig
                                                                                   referenzModule, _
                                                                                   gegenueberModule)
 
-        neueModule = New List(Of PVModul)
-        For Each pv1 As PVModul In referenzModule
+        neueModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+        For Each pv1 As Galnelio.Dachzeichnung.Controls.PVModul In referenzModule
             ' The reference module is looked up again by ID, so the module instance held by this
             ' field is the one checked and extended.
-            Dim neuesModul As PVModul = getModulByID(pv1.ID)
+            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModulByID(pv1.ID)
             If kannVerlaengertWerden(neuesModul, p_Richtung) Then
                 neueModule.Add(neuesModul)
             End If
@@ -232,9 +232,9 @@ Partial Public Class Zweilagig
 
         ' The rails are corrected before the fixing points are rebuilt, so the points follow the
         ' extended rails.
-        GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, Hochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
+        GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
-        For Each pv As PVModul In neueModule
+        For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In neueModule
             pv.CanSetPvmsItemsNow = False
         Next
 
@@ -281,7 +281,7 @@ Partial Public Class Zweilagig
                               Einstellungen.Aufstemmwinkel, _
                               VorhandeneModuleTxt, _
                               Roofelemente, _
-                              Hochkant, _
+                              ModulausrichtungHochkant, _
                               Einstellungen.Raster, _
                               Me.Konsolenausrichtung)
 
@@ -292,7 +292,7 @@ Partial Public Class Zweilagig
                 Return
             End If
 
-            For Each pvModul As PVModul In PvModule
+            For Each pvModul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                 pvModul.CanSetPvmsItemsNow = True
             Next
 
@@ -354,7 +354,7 @@ Partial Public Class Zweilagig
     ''' <summary>
     ''' Private, so new instances can only be created from within this class.
     ''' </summary>
-    Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+    Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub
 
