@@ -229,7 +229,7 @@ Partial Module GestellsystemFunktionen
         Dim linien As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
         If schienenrichtung_quer Then
-            For Each eintrag In ModulReihenVonOben
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulReihe)) In ModulReihenVonOben
                 For Each reihe As Galnelio.Dachzeichnung.Controls.ModulReihe In eintrag.Value
                     Dim laenge_mm As Double = reihe.Laenge_mm + zugabe_mm
                     Dim links_mm As Double = (reihe.X_Links_mm + reihe.X_Rechts_mm) / 2 - laenge_mm / 2
@@ -239,7 +239,7 @@ Partial Module GestellsystemFunktionen
                 Next
             Next
         Else
-            For Each eintrag In ModulSpaltenVonLinks
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte)) In ModulSpaltenVonLinks
                 For Each spalte As Galnelio.Dachzeichnung.Controls.ModulSpalte In eintrag.Value
                     Dim laenge_mm As Double = spalte.Laenge_mm + zugabe_mm
                     Dim oben_mm As Double = (spalte.Y_Oben_mm + spalte.Y_Unten_mm) / 2 - laenge_mm / 2
@@ -251,7 +251,7 @@ Partial Module GestellsystemFunktionen
         End If
 
         Dim breite_cm As Single = Convert.ToSingle(Schienenbreite_m * 100)
-        For Each linie In linien
+        For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In linien
             For Each abschnitt As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
                 Dim position As PointF
                 Dim groesse As SizeF
