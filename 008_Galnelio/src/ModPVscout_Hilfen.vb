@@ -331,4 +331,9 @@ Partial Public Module ModPVscout
 
 #End Region
 
+    ''' <summary>Whether the PV forum module database is active (ModStyleVerwaltung.PVForumDBAktiv).</summary>
+    Public Function isPVForumAktiv() As Boolean
+        Return ModStyleVerwaltung.PVForumDBAktiv()
+    End Function
+
 End Module
