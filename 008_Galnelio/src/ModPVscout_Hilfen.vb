@@ -336,4 +336,36 @@ Partial Public Module ModPVscout
         Return ModStyleVerwaltung.PVForumDBAktiv()
     End Function
 
+#Region "Hauptdach"
+
+    ''' <summary>Height of the main roof (the project's first roof) in m, 0 without a roof.</summary>
+    Private Function HauptdachFirsthoehe_m() As Decimal
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = getErstesDach()
+        If dach Is Nothing Then Return 0D
+        Return CDec(dach.Hoehe_mm) / 1000D
+    End Function
+
+    ''' <summary>Width of the main roof in m, 0 without a roof.</summary>
+    Private Function HauptdachBreite_m() As Decimal
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = getErstesDach()
+        If dach Is Nothing Then Return 0D
+        Return dach.dachBreite_mm / 1000D
+    End Function
+
+    ''' <summary>Depth of the main roof in m, 0 without a roof.</summary>
+    Private Function HauptdachTiefe_m() As Decimal
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = getErstesDach()
+        If dach Is Nothing Then Return 0D
+        Return dach.dachTiefe_mm / 1000D
+    End Function
+
+    ''' <summary>Pitch of the main roof in degrees, 0 without a roof.</summary>
+    Private Function HauptdachNeigung_grad() As Decimal
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = getErstesDach()
+        If dach Is Nothing Then Return 0D
+        Return dach.DachNeigung_grad
+    End Function
+
+#End Region
+
 End Module
