@@ -368,4 +368,34 @@ Partial Public Module ModPVscout
 
 #End Region
 
+#Region "Auslegungsparameter des Projekts"
+
+    ''' <summary>Lowest DC/AC design ratio of the project in percent.</summary>
+    Private Function getMinUeberdimensionierung_prozent() As Decimal
+        Return g_projekt.MinAuslegungsverhaeltnis_prozent
+    End Function
+
+    ''' <summary>Highest DC/AC design ratio of the project in percent.</summary>
+    Private Function getMaxUeberdimensionierung_prozent() As Decimal
+        Return g_projekt.MaxAuslegungsverhaeltnis_prozent
+    End Function
+
+    ''' <summary>
+    ''' Lowest total AC nominal power of the inverters (kW) where the project limits it, else 0.
+    ''' </summary>
+    Private Function getMinWechselrichterLeistung_kW() As Decimal
+        If Not g_projekt.ACNennLeistung_TotalCheckedAuslegungsparameter Then Return 0D
+        Return g_projekt.ACNennLeistungVon_TotalAuslegungsparameter
+    End Function
+
+    ''' <summary>
+    ''' Highest total AC nominal power of the inverters (kW) where the project limits it, else no limit.
+    ''' </summary>
+    Private Function getMaxWechselrichterLeistung_kW() As Decimal
+        If Not g_projekt.ACNennLeistung_TotalCheckedAuslegungsparameter Then Return Decimal.MaxValue
+        Return g_projekt.ACNennLeistungBis_TotalAuslegungsparameter
+    End Function
+
+#End Region
+
 End Module
