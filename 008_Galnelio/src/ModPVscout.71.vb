@@ -194,7 +194,7 @@ Partial Public Module ModPVscout
     ''' series, rescaled so its total matches the specific yield from the frequency-based
     ''' calculation.
     ''' </summary>
-    Public Function GetErzeugungslastgang(ByVal p_Kombi As Kombination.Data) As List(Of Double)
+    Public Function GetErzeugungslastgang(ByVal p_Kombi As Galnelio.Auslegung.Kombination.Data) As List(Of Double)
 
         'Daten sichern für die Klasse Ertragsberechnung
 
@@ -503,7 +503,7 @@ Partial Public Module ModPVscout
     ''' <returns></returns>
     Public Function MischenVonWRMitAkkuUndWrOhneZulassenBeimHochskallieren() As Boolean
 
-        Dim bkomb As Kombination.Data = g_projekt.AusgewaehlteKombination
+        Dim bkomb As Galnelio.Auslegung.Kombination.Data = g_projekt.AusgewaehlteKombination
 
         If (bkomb Is Nothing) Then
             Return False ' noch keine Kombination 
