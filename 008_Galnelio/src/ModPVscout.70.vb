@@ -169,7 +169,7 @@ Partial Public Module ModPVscout
 		Return Nothing
 	End Function
 
-	Public Function getDachinfoPVMMitVerschaltungsID(ByVal p_ID As Integer) As IPVModul
+	Public Function getDachinfoPVMMitVerschaltungsID(ByVal p_ID As Integer) As Galnelio.Interface.Elektrik.IPVModul
 		Dim eintrag As DachInfo
 		eintrag = getDachinfoMitVerschaltungsID(p_ID)
 		If eintrag Is Nothing Then

@@ -20,7 +20,7 @@ Partial Module ModPVscout
         Dim hersteller As List(Of String)
         Dim i As Integer
         Dim j As Integer
-        Dim xmlWriter As Xml.XmlTextWriter
+        Dim xmlWriter As System.Xml.XmlTextWriter
         Dim AS_encoding As System.Text.Encoding
 
         liste = getPVModulDatabase()
@@ -35,8 +35,8 @@ Partial Module ModPVscout
         'definieren, welches Encoding...
         AS_encoding = System.Text.Encoding.GetEncoding(28591)
         ' Code page 28591 sets both the XML declaration and the byte encoding of the file.
-        xmlWriter = New Xml.XmlTextWriter(xmlNameWithPath, AS_encoding)
-        xmlWriter.Formatting = Xml.Formatting.Indented
+        xmlWriter = New System.Xml.XmlTextWriter(xmlNameWithPath, AS_encoding)
+        xmlWriter.Formatting = System.Xml.Formatting.Indented
 
         xmlWriter.WriteStartElement(dictSprache(320760))
         xmlWriter.WriteAttributeString(dictSprache(285560), Application.ProductVersion)
