@@ -11,7 +11,7 @@ Partial Module GestellsystemFunktionen
     ''' Sets a fixing point at every crossing of a rail with a structure member: for vertical members
     ''' (rafters, raised seams) on horizontal rails, for horizontal members (purlins) on vertical
     ''' rails. The point sits on the member's centre line (its left or top edge plus half of
-    ''' p_BreiteDK_cm) and on the rail's centre line; members that do not reach the rail give none.
+    ''' p_BreiteDK_cm) and on the rail's centre line, where that line crosses the rail's span.
     ''' The points are added unselected; the callers select them afterwards.
     ''' Example: rail from x 100 to 500 at y 200 (4 cm high), rafter at left 160, 8 cm wide, from y 0
     ''' to 900: a point centred at (164, 202), i.e. its corner at (159, 197).
@@ -25,8 +25,6 @@ Partial Module GestellsystemFunktionen
         Dim dach As Galnelio.Dachzeichnung.RoofElemente = DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente)
         For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In Schienen
             For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DachKonstruktionen
-                Dim dkOben_cm As Double = CDbl(dk.top_cm(True))
-                Dim dkUnten_cm As Double = dkOben_cm + dk.DachkonstruktionsSize_cm.Height
                 Dim x_cm As Double
                 Dim y_cm As Double
                 If DachKonstruktionenAusrichtungVertikal Then
@@ -34,13 +32,11 @@ Partial Module GestellsystemFunktionen
                     x_cm = CDbl(dk.left_cm) + BreiteDK_cm / 2
                     y_cm = (schiene.Top_cm + schiene.Bottom_cm) / 2
                     If x_cm < schiene.Left_cm OrElse x_cm > schiene.Right_cm Then Continue For
-                    If y_cm < dkOben_cm OrElse y_cm > dkUnten_cm Then Continue For
                 Else
                     If schiene.istHorizontal() Then Continue For
                     x_cm = (schiene.Left_cm + schiene.Right_cm) / 2
-                    y_cm = dkOben_cm + BreiteDK_cm / 2
+                    y_cm = CDbl(dk.top_cm(True)) + BreiteDK_cm / 2
                     If y_cm < schiene.Top_cm OrElse y_cm > schiene.Bottom_cm Then Continue For
-                    If x_cm < CDbl(dk.left_cm) OrElse x_cm > CDbl(dk.right_cm) Then Continue For
                 End If
                 Dim punkt As New Galnelio.Dachzeichnung.Controls.RafterPoint(New PointF(CSng(x_cm - c_BefestigungspunktGroesse_cm / 2), CSng(y_cm - c_BefestigungspunktGroesse_cm / 2)),
                                              dach.GetFactor(), dach, -1, c_BefestigungspunktGroesse_cm)
