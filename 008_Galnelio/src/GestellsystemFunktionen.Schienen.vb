@@ -378,4 +378,51 @@ Partial Module GestellsystemFunktionen
         Next
     End Sub
 
+    ''' <summary>
+    ''' Sets the base rails on the structure members under the module field at a prescribed spacing
+    ''' (every so many members, given as p_Abstand_m): from the members in DkUnter, ordered across
+    ''' the field, the first is taken and then each one lying at least p_Abstand_m (less 1 cm for
+    ''' drawing tolerance) past the last one taken. The rails run as in setzeGrundSchienenParalellZurDk.
+    ''' Example: rafter centres 0, 80, 160, 240, 320 cm, every second one (1.6 m): rails on 0, 160, 320.
+    ''' </summary>
+    Public Sub setzeGrundSchienenParalellZurDkNachVorgabe(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                                          ByVal PvModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul),
+                                                          ByVal DkUnter As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion),
+                                                          ByVal MaximaleBreite_m As Double,
+                                                          ByVal MaximaleHoehe_m As Double,
+                                                          ByVal p_Abstand_m As Double,
+                                                          ByVal p_Schienenbreite_m As Double,
+                                                          ByVal BreiteDK_cm As Double,
+                                                          ByVal Skalierungsfaktor As Single,
+                                                          ByVal RoofElemente As Object,
+                                                          ByVal DachKonstruktionenAusrichtungVertikal As Boolean)
+        If PvModule Is Nothing OrElse PvModule.Count = 0 OrElse DkUnter Is Nothing OrElse DkUnter.Count = 0 Then Return
+
+        Dim mitten As New List(Of Double)
+        For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+            Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+            If Not mitten.Contains(mitte_cm) Then mitten.Add(mitte_cm)
+        Next
+        mitten.Sort()
+
+        Dim gewaehlt As New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+        Dim letzte_cm As Double = mitten(0)
+        For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+            Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+            If mitte_cm = mitten(0) Then gewaehlt.Add(dk) : Exit For
+        Next
+        For i As Integer = 1 To mitten.Count - 1
+            If mitten(i) - letzte_cm >= p_Abstand_m * 100 - 1 Then
+                letzte_cm = mitten(i)
+                For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+                    Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+                    If mitte_cm = mitten(i) Then gewaehlt.Add(dk) : Exit For
+                Next
+            End If
+        Next
+
+        ' Each member taken gets its rail; no further member is skipped (spacing 0).
+        setzeGrundSchienenParalellZurDk(Schienen, PvModule, gewaehlt, MaximaleBreite_m, MaximaleHoehe_m, 0, p_Schienenbreite_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 0)
+    End Sub
+
 End Module
