@@ -384,7 +384,7 @@ Partial Public Module ModPVscout
 
     Private Function getDefaultModulverteiler() As Modulverteiler
         Try
-            Dim modulverteilerlist As List(Of Modulverteiler) = getModulverteilerDatabase()
+            Dim modulverteilerlist As List(Of PVscout.Artikel.Modulverteiler) = getModulverteilerDatabase()
             If (modulverteilerlist Is Nothing) Then
                 Return Nothing
             Else

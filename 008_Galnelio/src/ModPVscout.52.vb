@@ -174,7 +174,7 @@ Partial Public Module ModPVscout
             p_txt = sepFuegeAnStringAn(p_txt, maskiereWert(p_item.BezeichnungOhneHersteller), p_sep)
 
         ElseIf spaltenTitel = "EINHEIT" Then
-            p_txt = sepFuegeAnStringAn(p_txt, CStr(p_item.artikel.Einheit), p_sep)
+            p_txt = sepFuegeAnStringAn(p_txt, p_item.artikel.Einheit.ToString(), p_sep)
 
         Else
             p_txt = sepFuegeAnStringAn(p_txt, "", p_sep)

@@ -141,7 +141,7 @@ Partial Module ModPVscout
             Next
         End If
 
-        func(g_projekt)
+        func(g_projekt.ACAnschlussplan)
     End Sub
 
     Public Sub g_dlgMain_Kabellaenge_AbUV_Changed(ByVal sender As Object, ByVal p_UnterverteilungID As Integer, ByVal p_Kabellaenge_m As Decimal, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)
