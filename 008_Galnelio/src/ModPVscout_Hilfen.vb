@@ -398,4 +398,12 @@ Partial Public Module ModPVscout
 
 #End Region
 
+    ''' <summary>
+    ''' Whether a combination's phase imbalance exceeds the limit (W), i.e. the combination does not
+    ''' keep it (Kombination.Data.PhasenschieflastEingehalten).
+    ''' </summary>
+    Private Function ueberschreitetSchieflast(ByVal p_Kombination As Object, ByVal p_GrenzeSchieflast_W As Double) As Boolean
+        Return Not DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).PhasenschieflastEingehalten(p_GrenzeSchieflast_W)
+    End Function
+
 End Module
