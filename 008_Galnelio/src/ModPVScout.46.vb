@@ -74,13 +74,13 @@ Partial Public Module ModPVscout
             'Falls keine Auslegung gefunden wurde.
             If m_neueKombis Is Nothing OrElse m_neueKombis.getKombinationen Is Nothing OrElse m_neueKombis.getKombinationen.Count <= 0 Then
                 Projekt.addWarnings()
-                StatusMonitor.displayMessage(StatusMonitor.StatusMonitor, auslegungfailedmessage)
+                addMsg(up(), auslegungfailedmessage)
 
                 ' Only on failure does the module variance status receive the roof lists captured
                 ' at the start and after changes.
                 setStatusmonitorModulvarianz(m_ModulvarianzInitDach, m_ModulvarianzGeaendertesDach)
             Else
-                StatusMonitor.removeMessage(StatusMonitor.StatusMonitor, auslegungfailedmessage)
+                remMsg(up(), auslegungfailedmessage)
             End If
 
             'Wurden Solaredge 3-phasing Optimizer verwendet?
@@ -115,9 +115,9 @@ Partial Public Module ModPVscout
             Dim solaredge3partyOptimizerRemoved As New StatusMonitor.Objekt(StatusMonitor.Message.SOLAREDGE_3PARTY_OPTIMIZER_VERWORFEN, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
 
             If solaredge3partyOptimizerOn Then
-                StatusMonitor.displayMessage(StatusMonitor.StatusMonitor, solaredge3partyOptimizerRemoved)
+                addMsg(up(), solaredge3partyOptimizerRemoved)
             Else
-                StatusMonitor.removeMessage(StatusMonitor.StatusMonitor, solaredge3partyOptimizerRemoved)
+                remMsg(up(), solaredge3partyOptimizerRemoved)
             End If
 
         Catch ex As Exception
