@@ -36,7 +36,7 @@ Partial Public Module ModPVscout
         End If
 
         ' nicht hinzufügen, falls Menge <= Null
-        If p_Article.Count <= 0 Then
+        If p_Article.Anzahl <= 0 Then
             Exit Sub
         End If
 
@@ -58,7 +58,7 @@ Partial Public Module ModPVscout
         If Not p_Join Then
             ' Bei nicht-verbundenen Artikeln wird immer ein neuer Artikel erzeugt
             ' Artikel zuletzt hizufügen
-            p_List.append(CType(p_Article.Clone(), BillOfMaterialsItem))
+            p_List.addItem(CType(p_Article.Clone(), BillOfMaterialsItem))
             ' Non-joined items are always appended as a separate clone. Leaving early keeps the
             ' join path from adding the item a second time.
             Exit Sub
@@ -66,7 +66,7 @@ Partial Public Module ModPVscout
 
         ' Artikel bereits in Stückliste vorhanden, Menge addieren
         ' Ansonsten Position hinzufügen
-        p_List.add(CType(p_Article.Clone(), BillOfMaterialsItem))
+        p_List.joinItem(CType(p_Article.Clone(), BillOfMaterialsItem))
 
     End Sub
 
