@@ -135,9 +135,9 @@ Partial Public Module ModPVscout
         ' METER_DREI_NKST, everything else STUECK.
         If p_item.artikel.Einheit Is Nothing Then
             If TypeOf p_item.artikel Is Galnelio.Artikel.Kabel Then
-                p_item.artikel.setEinheit(Galnelio.Typ.Unit.METER_DREI_NKST)
+                p_item.artikel.Einheit = Galnelio.Typ.Unit.METER_DREI_NKST
             Else
-                p_item.artikel.setEinheit(Galnelio.Typ.Unit.STUECK)
+                p_item.artikel.Einheit = Galnelio.Typ.Unit.STUECK
             End If
         End If
 

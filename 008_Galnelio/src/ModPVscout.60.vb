@@ -103,12 +103,12 @@ Partial Module ModPVscout
     ''' </summary>
     Public Function VerpackungseinheitUeberschreiben(p_item As Galnelio.Stueckliste.BillOfMaterialsItem) As String
         If p_item.Anzahl <> 1 Then
-            If p_item.Artikelreferenz.Einheit = Galnelio.Typ.Unit.STUECK AndAlso p_item.Artikelreferenz.Verpackung.Verpackungseinheit IsNot Nothing Then
+            If p_item.Artikel.Einheit = Galnelio.Typ.Unit.STUECK AndAlso p_item.Artikel.Verpackung.Verpackungseinheit IsNot Nothing Then
                 Return "noLanguage"
             End If
         End If
 
-        If p_item.Artikelreferenz.Einheit = Galnelio.Typ.Unit.STUECK Then
+        If p_item.Artikel.Einheit = Galnelio.Typ.Unit.STUECK Then
             ' The Integer 1 is converted implicitly to the String "1".
             Return 1
         End If
