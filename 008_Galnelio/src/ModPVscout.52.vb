@@ -135,9 +135,9 @@ Partial Public Module ModPVscout
         ' METER_DREI_NKST, everything else STUECK.
         If p_item.artikel.Einheit Is Nothing Then
             If TypeOf p_item.artikel Is Galnelio.Artikel.Kabel Then
-                p_item.artikel.setEinheit(Galnelio.Typ.Unit.METER_DREI_NKST)
+                p_item.artikel.Einheit = Galnelio.Typ.Unit.METER_DREI_NKST
             Else
-                p_item.artikel.setEinheit(Galnelio.Typ.Unit.STUECK)
+                p_item.artikel.Einheit = Galnelio.Typ.Unit.STUECK
             End If
         End If
 
@@ -174,7 +174,7 @@ Partial Public Module ModPVscout
             p_txt = sepFuegeAnStringAn(p_txt, maskiereWert(p_item.BezeichnungOhneHersteller), p_sep)
 
         ElseIf spaltenTitel = "EINHEIT" Then
-            p_txt = sepFuegeAnStringAn(p_txt, CStr(p_item.artikel.Einheit), p_sep)
+            p_txt = sepFuegeAnStringAn(p_txt, p_item.artikel.Einheit.ToString(), p_sep)
 
         Else
             p_txt = sepFuegeAnStringAn(p_txt, "", p_sep)
