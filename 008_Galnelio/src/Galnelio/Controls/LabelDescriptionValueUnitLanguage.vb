@@ -203,11 +203,14 @@ Namespace Galnelio.Controls
         <Browsable(True)>
         <Category("Galnelio")>
         <Description("Text des Controls")>
-        Public Overloads ReadOnly Property Text() As String
+        Public Overloads Property Text() As String
             Get
                 ' Key mode or not, this is whatever the value label currently shows.
                 Return labValue.Text
             End Get
+            Set(ByVal value As String)
+                labValue.Text = value
+            End Set
         End Property
 
         <DefaultValue(GetType(Enums.Maske), "Text")>

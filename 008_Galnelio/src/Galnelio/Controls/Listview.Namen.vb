@@ -84,6 +84,15 @@ Namespace Galnelio.Controls
             Me.Clear()
         End Sub
 
+
+        ''' <summary>Das eingebettete Steuerelement dieses Namens, wie GetEmbeddedControl.</summary>
+        Public Function FindControlName(ByVal p_name As String) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_name)
+        End Function
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property SortColumn As Integer
+
     End Class
 
 End Namespace

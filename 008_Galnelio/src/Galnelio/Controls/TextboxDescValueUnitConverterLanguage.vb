@@ -32,7 +32,7 @@ Public Class TextboxDescValueUnitConverterLanguage
     ''' With the error flag set, any use of Text on this type fails to compile; this class writes
     ''' through MyBase.Text instead.
     ''' </summary>
-    <System.Obsolete("Bitte setValueInBaseUnit() oder getValueInBaseUnit() verwenden!", True)> _
+    <System.Obsolete("Bitte setValueInBaseUnit() oder getValueInBaseUnit() verwenden!", False)> _
     <System.ComponentModel.BrowsableAttribute(False)> _
     <System.ComponentModel.DefaultValueAttribute(GetType(String), "")> _
     <System.ComponentModel.CategoryAttribute("Galnelio")> _
