@@ -34,6 +34,12 @@ Namespace Galnelio.Controls
             Me.SelectedIndex = CInt(p_index)
         End Sub
 
+
+        ''' <summary>Trägt einen Eintrag in die Liste ein.</summary>
+        Public Function Add(ByVal p_item As Object) As Integer
+            Return Me.Items.Add(p_item)
+        End Function
+
     End Class
 
 End Namespace

@@ -1,0 +1,148 @@
+''' <summary>
+''' Die Namen, unter denen die Teile des Internet-Updates die Hintergrundarbeiten und die Anzeigen des
+''' Dialogs rufen; jeder führt auf das Steuerelement, das der Designer dafür anlegt.
+''' </summary>
+Partial Class FrmInternetUpdate
+    Inherits FrmBase
+
+    ''' <summary>Die erste Arbeit eines Laufs: prüft die Lizenzdaten beim Server und holt die Modultabelle.</summary>
+    Private ReadOnly Property bgwVersionsInfo As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerLizenzdatei
+        End Get
+    End Property
+
+    Private ReadOnly Property bwVersionCheck As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerLizenzdatei
+        End Get
+    End Property
+
+    Private ReadOnly Property bgwProgrammUpdate As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerProgrammUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property bwProgrammUpdate As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerProgrammUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property bgwDatenbankUpdate As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerDatenbankupdate
+        End Get
+    End Property
+
+    Private ReadOnly Property bwDatenbank As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerDatenbankupdate
+        End Get
+    End Property
+
+    Private ReadOnly Property bgwStandortUpdate As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerStandorteUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property bwStandorte As System.ComponentModel.BackgroundWorker
+        Get
+            Return Me.BackgroundWorkerStandorteUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property pbProgramm As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarProgrammUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property pbProgrammUpdate As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarProgrammUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property pbDatenbank As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarDatenbankUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property pbStandorte As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarStandorteUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property lblProgrammProzent As Galnelio.Controls.Label
+        Get
+            Return Me.labProgrammUpdateWert
+        End Get
+    End Property
+
+    Private ReadOnly Property lblDatenbankProzent As Galnelio.Controls.Label
+        Get
+            Return Me.labDatenbankUpdateWert
+        End Get
+    End Property
+
+    Private ReadOnly Property lblStandorteProzent As Galnelio.Controls.Label
+        Get
+            Return Me.labStandorteUpdateWert
+        End Get
+    End Property
+
+    Private ReadOnly Property lblRemoteVersion As Galnelio.Controls.Label
+        Get
+            Return Me.tbRemoteVersionProgramm
+        End Get
+    End Property
+
+    Private ReadOnly Property lblAnzahlStandorte As Galnelio.Controls.Label
+        Get
+            Return Me.tbRemoteAnzahlStandorte
+        End Get
+    End Property
+
+    Private ReadOnly Property lblAnzahlDatenbanken As Galnelio.Controls.Label
+        Get
+            Return Me.tbRemoteAnzahlDatenbanken
+        End Get
+    End Property
+
+    Private ReadOnly Property cbStandorteUpdate As Galnelio.Controls.CheckBoxLanguage
+        Get
+            Return Me.cbStandortUpdate
+        End Get
+    End Property
+
+    ''' <summary>Das Protokoll des Laufs (Statusfeld).</summary>
+    Private ReadOnly Property tbProtokoll As System.Windows.Forms.RichTextBox
+        Get
+            Return Me.rtbStatus
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Statusobject As System.Windows.Forms.RichTextBox
+        Get
+            Return Me.rtbStatus
+        End Get
+    End Property
+
+    ''' <summary>Der Knopf, der den Lauf startet (OK des Dialogs).</summary>
+    Private ReadOnly Property btnStart As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.buFrmBaseOk
+        End Get
+    End Property
+
+    ''' <summary>Läuft noch eine der Hintergrundarbeiten?</summary>
+    Private Function updateLaeuft() As Boolean
+        Return Me.sindBackgroundWorkerAktiv()
+    End Function
+
+End Class

@@ -1,0 +1,101 @@
+Namespace GUI.Service
+    ''' <summary>
+    ''' Designer-Teil der Seite Wirtschaftlichkeit/Finanzierung: die Eingabefelder, Auswahllisten und
+    ''' Bereiche, die der Code der übrigen Teile benutzt und die kein anderer Designer-Teil deklariert.
+    ''' </summary>
+    Partial Class UserWirtschaftlichkeitsFinanzierung
+        Inherits Galnelio.UserControl
+
+        Friend WithEvents CHKKreditTilgungDurchSteuerersparnis As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents ComboBoxAbschreibungsdauer As Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents ComboBoxAbschreibungsmethode As Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents ComboBoxEinkommensKoerperschaftssteuer As Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents LabelAbschreibungsdauer As Galnelio.Controls.LabelLanguage
+        Friend WithEvents PanelKredite As Galnelio.Controls.Panel
+        Friend WithEvents cboAbschreibungsmethode As Galnelio.Controls.ComboBox
+        Friend WithEvents cboAnlagenart As Galnelio.Controls.ComboBox
+        Friend WithEvents cboBauherrPersonenidentitaet As Galnelio.Controls.ComboBox
+        Friend WithEvents cboBundesland As Galnelio.Controls.ComboBox
+        Friend WithEvents cboJahr As Galnelio.Controls.ComboBox
+        Friend WithEvents cboMonat As Galnelio.Controls.ComboBox
+        Friend WithEvents cboProjektzinsenProjektBeginn As Galnelio.Controls.ComboBox
+        Friend WithEvents cboReparaturuecklageJahresmonat As Galnelio.Controls.ComboBox
+        Friend WithEvents cboSteuerzahler As Galnelio.Controls.ComboBox
+        Friend WithEvents chkDisagio As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkGewerbesteuer As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkSonderAfa As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkSonderabschreibung As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkUmsatzsteuer As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkVorsteuerabzug As Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents ctrnumFinanzWirtschaftlichkeitsanlageErtrag As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumUserControlWirtschaftlichkeitsanlageLeistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungCentStufe1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungCentStufe2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungCentStufe3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungJahreStufe1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungJahreStufe2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumVerguetungJahreStufe3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumWirtschaftlichkeitsinvestitionenBrutto As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumWirtschaftlichkeitsinvestitionenUmsatzsteuer As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents ctrnumWirtschaftlichkeitsverguetungeinspeiseverguetungBetrag As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents labAbschreibungsdauerEinheit As Galnelio.Controls.LabelLanguage
+        Friend WithEvents m_grpCreditparams As Galnelio.Controls.GroupBoxLanguage
+        Friend WithEvents nudAbschreibungssatz As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudAufteilungJahr1 As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudAufteilungJahr2 As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudAufteilungJahr3 As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudAufteilungJahr4 As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudAufteilungJahr5 As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudDisagio As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudEigenverbrauchProzent As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudEinkommensteuer As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudHebesatz As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudKoerperschaftsteuer As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudNetzbezugsstromKostensteigerung As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudSoli As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudSteuersatz As Galnelio.Controls.NumericUpDown
+        Friend WithEvents nudZinssatz As Galnelio.Controls.NumericUpDown
+        Friend WithEvents numEigenverbrauch As Galnelio.Controls.NumericUpDown
+        Friend WithEvents numNutzungsdauer As Galnelio.Controls.NumericUpDown
+        Friend WithEvents pnlEinspeisung As Galnelio.Controls.Panel
+        Friend WithEvents pnlNebenkosten As Galnelio.Controls.Panel
+        Friend WithEvents rdbUmsMwstEnthalten As System.Windows.Forms.RadioButton
+        Friend WithEvents txtAnschaffung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAufteilungJahr1 As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAufteilungJahr2 As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAufteilungJahr3 As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAufteilungJahr4 As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAufteilungJahr5 As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtAuszahlung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtDirektvermarktungsabschlag As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtEigenkapitalanteil As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtEigenkapitalrendite As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtEigenverbrauch As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtEigenverbrauchsanteil As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtErtragssteuersatz As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtFixerZinssatz As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtGrundpreis As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtInvest As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtInvestition As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtJahr As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtJahresverbrauch As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtKirchensteuer As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtKreditbetrag As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtKreditsumme As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtLeistung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtRestanteil As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSonderAfa As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSonstige As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSonstigeKosten As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSonstigeSteuer As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSpezifischerErtrag As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtSteueranteil As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtStrompreis As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtUeberschussbeteiligung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtUmsatzsteuer As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtVerguetungsdauer As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtVerguetungssatz As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtVersicherung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtWartung As Galnelio.Controls.TextBoxMaskedLanguage
+    End Class
+End Namespace
