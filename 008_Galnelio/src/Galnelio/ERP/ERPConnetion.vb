@@ -67,6 +67,41 @@ Namespace Galnelio.ERP
             End If
             Return False
         End Function
+
+        Private m_ERPDatei As String
+
+        ''' <summary>
+        ''' Meldet das Programm bei der ERP-Schnittstelle an, deren Kennung (guid) es beim Start bekam,
+        ''' wie checkERPImportStart.
+        ''' </summary>
+        Public Function anmelden(ByVal p_guid As String) As Boolean
+            Return checkERPImportStart(p_guid)
+        End Function
+
+        ''' <summary>Ist das Programm über eine ERP-Schnittstelle gestartet?</summary>
+        Public Function IstAktiv() As Boolean
+            Return Partner.bem <> Partner.ERPPartner.None
+        End Function
+
+        ''' <summary>Die Datei mit den Auftragsdaten, die die ERP-Schnittstelle übergab.</summary>
+        Public Sub setERPDatei(ByVal p_Datei As String)
+            m_ERPDatei = p_Datei
+        End Sub
+
+        ''' <summary>Übernimmt Auftragsdaten ins Projekt, wie ModPVscout.setOrderDataQuavitecSharp.</summary>
+        Public Sub uebernehmeOrderData(ByVal p_OrderData As OrderData)
+            ModPVscout.setOrderDataQuavitecSharp(p_OrderData)
+        End Sub
+
+        ''' <summary>Übernimmt die Projektdaten einer Vellemex-Datei, wie setProjektdatenVellemex.</summary>
+        Public Sub uebernehmeVellemexProjekt(ByVal p_Projekt As Vellemex.Vellemex_Projekt)
+            Vellemex.ImExportProjektdaten.setProjektdatenVellemex(p_Projekt)
+        End Sub
+
+        ''' <summary>Übernimmt die Projektdaten einer StepAhead-Datei, wie setProjektdatenStepAhead.</summary>
+        Public Sub uebernehmeStepAheadProjekt(ByVal p_Projekt As StepAhead.StepAhead_Projekt)
+            StepAhead.ImExportProjektdaten.setProjektdatenStepAhead(p_Projekt)
+        End Sub
     End Module
 
 

@@ -1,0 +1,152 @@
+''' <summary>
+''' Die Namen, unter denen die Teile des Dialogs Ausdruckerweiterung die Bilder und ihre Löschknöpfe
+''' rufen; jeder führt auf das Steuerelement, das der Designer dafür anlegt (Bild n = PicGruppe1_n,
+''' btnDeleteBild n = btnDelete n).
+''' </summary>
+Partial Class FrmAusdruckErweiterung
+
+    Private ReadOnly Property Bild1 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_1
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild2 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_2
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild3 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_3
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild4 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_4
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild5 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_5
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild6 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_6
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild7 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_7
+        End Get
+    End Property
+
+    Private ReadOnly Property Bild8 As Galnelio.Controls.PictureBox
+        Get
+            Return Me.PicGruppe1_8
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild1 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete1
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild2 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete2
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild3 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete3
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild4 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete4
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild5 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete5
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild6 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete6
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild7 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete7
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild8 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete8
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild9 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete9
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild10 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete10
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild11 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete11
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild12 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete12
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild13 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete13
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild14 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete14
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild15 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete15
+        End Get
+    End Property
+
+    Private ReadOnly Property btnDeleteBild16 As Galnelio.Controls.ButtonLanguage
+        Get
+            Return Me.btnDelete16
+        End Get
+    End Property
+
+End Class
