@@ -52,7 +52,7 @@ Partial Public Class PrintRangeACPlan
             p_position = Me.Skaliere(62)
             p_color = SehrHellesGrau
         End If
-        Me.druckeText(text, m_fontArial21Bold, p_color, m_randLinks, _
+        Me.Write(text, m_fontArial21Bold, p_color, m_randLinks, _
             p_position, m_real_maxX - m_randLinks - m_randRechts, _
             p_width, p_alignment)
     End Sub
@@ -81,7 +81,7 @@ Partial Public Class PrintRangeACPlan
             p_width = CInt(m_real_maxX - m_randLinks - m_randRechts)
             p_color = SehrHellesGrau
         End If
-        Me.druckeText(text, m_fontArial18Kursiv, p_color, m_randLinks, _
+        Me.Write(text, m_fontArial18Kursiv, p_color, m_randLinks, _
             p_position, p_width, p_height, p_alignment)
     End Sub
 #End Region
@@ -111,7 +111,7 @@ Partial Public Class PrintRangeACPlan
 
         Me.Graphics.FillRectangle(m_brushGrau, p_rect)
 
-        Me.druckeText(text, p_font, New Pen(New SolidBrush(Color.Black)).Color, _
+        Me.Write(text, p_font, New Pen(New SolidBrush(Color.Black)).Color, _
             p_rect, Alignment.LinksMitte, newLine)
 
         ' Places the cursor 0.8 below the grey bar so the next row does not touch it.
@@ -162,8 +162,8 @@ Partial Public Class PrintRangeACPlan
 
 #Region "WriteKeyValue(Single, String, Single, String, Single, Font, Boolean)"
     Private Sub WriteKeyValue(xPosition1 As Single, key As String, xPosition2 As Single, value As String, yPosition As Single, p_font As Font, newLine As Boolean)
-        Me.druckeText(key, p_font, xPosition1, yPosition)
-        Me.druckeText(value, p_font, xPosition2, yPosition)
+        Me.Write(key, p_font, xPosition1, yPosition)
+        Me.Write(value, p_font, xPosition2, yPosition)
         ' The cursor moves by one line height whatever yPosition was passed, so rows printed at an
         ' explicit position still advance m_CursorY.
         If newLine Then
@@ -177,8 +177,8 @@ Partial Public Class PrintRangeACPlan
 #Region "WriteKeyValue(Single, String, Single, String, Single, Font, Font, Boolean)"
     Private Sub WriteKeyValue(xPosition1 As Single, key As String, xPosition2 As Single, value As String, yPosition As Single, p_fontRegular As Font, p_fontBold As Font, newLine As Boolean)
 
-        Me.druckeText(key, p_fontBold, xPosition1, yPosition)
-        Me.druckeText(value, p_fontRegular, xPosition2, yPosition)
+        Me.Write(key, p_fontBold, xPosition1, yPosition)
+        Me.Write(value, p_fontRegular, xPosition2, yPosition)
         If newLine Then
             ' Line height is taken from the bold key font, which is usually the taller one.
             m_CursorY = m_CursorY + Me.Graphics.MeasureString(" ", p_fontBold).Height
