@@ -9,7 +9,7 @@ Partial Class Rail
         End Sub
 
         Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, ByVal p_Size_cm As SizeF, _
-                       ByVal p_ModulfeldIDList As Object, ByVal p_Art As Object)
+                       Optional ByVal p_ModulfeldIDList As Object = Nothing, Optional ByVal p_Art As Object = Nothing)
             MyBase.New()
             Me.parentRoofElemente = p_Parent
             m_positionInCM = p_Position_cm
@@ -52,6 +52,20 @@ Partial Class Rail
             Me.Selected = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' The connection a rail was joined through; GestellsystemFunktionen matches merged rails by it
+    ''' and their size. Nothing until a connection is set.
+    ''' </summary>
+    Public Property ref_Verbindung As Object
+
+    ''' <summary>
+    ''' Whether a point (cm on the roof) lies on the rail: within its span, edges included.
+    ''' </summary>
+    Public Function IsPointInLine(ByVal p_Punkt_cm As PointF) As Boolean
+        Return p_Punkt_cm.X >= Me.Left_cm AndAlso p_Punkt_cm.X <= Me.Right_cm AndAlso
+               p_Punkt_cm.Y >= Me.Top_cm AndAlso p_Punkt_cm.Y <= Me.Bottom_cm
+    End Function
 
 End Class
 

@@ -383,7 +383,7 @@ Public Class Mach1SuedAufstaenderung
             For Each abschnitt In strecken
                 Dim startPos As New PointF(CSng(abschnitt.Start), CSng(key.Key))
                 Dim size As New SizeF(CSng(abschnitt.Laenge), CSng(Me.Gestellsystem.SchienenbreiteEindimensional_m * 100))
-                Dim schiene As Rail = New Rail(startPos, Skalierungsfaktor, RoofElemente, size, New List(Of Integer), enumArtDerSchiene.Modultrager)
+                Dim schiene As Rail = New Rail(startPos, Skalierungsfaktor, RoofElemente, size, New List(Of Integer), enumArtDerSchiene.Modultraeger)
                 schiene.Selected = True
                 Schienen.Add(schiene)
             Next
@@ -1032,7 +1032,7 @@ Public Class Mach1SuedAufstaenderung
     '------------------------------------------------------------------------------------------------------------------------------
     ' Zusammenfassen der Spalte und Reihe unterscheidet nach Hochkant oder nicht.
     '------------------------------------------------------------------------------------------------------------------------------
-    Private Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+    Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(p_ListeModule As ICollection(Of PVModul), p_AbstandHorizontal_mm As Double, p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
         ' Gaps are widened by 1%, so 20 mm becomes 20.2 mm and neighbours at exactly the nominal
         ' gap are still found despite rounding.
         Dim tol As Double = 0.01
