@@ -20,8 +20,8 @@ Partial Public Class FrmWechselrichter
 
 #Region " Konstruktor "
 
-    Public Sub New(ByVal p_parentForm As Form, ByVal p_title As String, ByVal p_WRListBenutzer As List(Of Wechselrichter), _
-                   ByVal p_WRListMelvaTo As List(Of Wechselrichter), ByVal p_defaultWechselrichter As Wechselrichter, _
+    Public Sub New(ByVal p_parentForm As Form, ByVal p_title As String, ByVal p_WRListBenutzer As List(Of PVscout.Artikel.Wechselrichter), _
+                   ByVal p_WRListMelvaTo As List(Of PVscout.Artikel.Wechselrichter), ByVal p_defaultWechselrichter As PVscout.Artikel.Wechselrichter, _
                    ByVal p_toString As FrmMain.delegateLanguageString)
 
         MyBase.New(p_parentForm, p_title, True, True, True, True)
@@ -52,7 +52,7 @@ Partial Public Class FrmWechselrichter
         ' check.
         If Not p_WRListBenutzer Is Nothing Then
             m_WrListBenutzer = p_WRListBenutzer
-        Else : m_WrListBenutzer = New List(Of Wechselrichter)
+        Else : m_WrListBenutzer = New List(Of PVscout.Artikel.Wechselrichter)
         End If
 
         ' When no supplier list is given, m_WrListMelvaTo stays Nothing. fillListViewCopy accepts
@@ -142,7 +142,7 @@ Partial Public Class FrmWechselrichter
         Else
             Dim i As Integer = 1
 
-            For Each item As Wechselrichter In m_WrListBenutzer
+            For Each item As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
 
                 ' With Option Strict Off, the integer becomes the row's text: a running number
                 ' starting at 1.
@@ -166,13 +166,13 @@ Partial Public Class FrmWechselrichter
         End If
     End Sub
 
-    Private Sub fillListViewCopy(ByVal p_WrListMelvaTo As List(Of Wechselrichter))
+    Private Sub fillListViewCopy(ByVal p_WrListMelvaTo As List(Of PVscout.Artikel.Wechselrichter))
         lvListeCopy.Items.Clear()
 
         If p_WrListMelvaTo IsNot Nothing Then
             Dim i As Integer = 1
 
-            For Each item As Wechselrichter In p_WrListMelvaTo
+            For Each item As PVscout.Artikel.Wechselrichter In p_WrListMelvaTo
                 Dim lvi As New ListViewItem(i)
 
                 With lvi.SubItems
@@ -200,7 +200,7 @@ Partial Public Class FrmWechselrichter
 
             Dim i As Integer = 1
 
-            For Each wr As Wechselrichter In m_WrListBenutzer
+            For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
                 Dim lvi As ListViewItem = Nothing
                 lvi = New ListViewItem(i)
 

@@ -18,7 +18,7 @@ Partial Public Class FrmWechselrichter
     ''' <summary>
     ''' Check ob WR bereits als Benutzerartikel vorhanden ist.
     ''' </summary>
-    Private Function testeObWrSchonVorhandenIst(ByVal p_WR As Wechselrichter) As Boolean
+    Private Function testeObWrSchonVorhandenIst(ByVal p_WR As PVscout.Artikel.Wechselrichter) As Boolean
 
         Dim schonAngelegt = False
         ' With no user list or an empty one, nothing counts as a duplicate.
@@ -26,7 +26,7 @@ Partial Public Class FrmWechselrichter
             Return False
         End If
 
-        Dim datenBankWR As Wechselrichter
+        Dim datenBankWR As PVscout.Artikel.Wechselrichter
         For Each datenBankWR In Me.m_WrListBenutzer
 
             ' A duplicate needs all four fields to match: German and English name, manufacturer
@@ -42,7 +42,7 @@ Partial Public Class FrmWechselrichter
         Return schonAngelegt
     End Function
 
-    Private Function testeObWrSchonVorhandenIst_Renriza(ByVal p_WR As Wechselrichter) As Boolean
+    Private Function testeObWrSchonVorhandenIst_Renriza(ByVal p_WR As PVscout.Artikel.Wechselrichter) As Boolean
         ' Always False, so every inverter counts as not present.
         Return False
     End Function
@@ -97,13 +97,13 @@ Partial Public Class FrmWechselrichter
 #End Region
 
 
-    Private Function testeObWRArtikelnummerSchonVorhandenIst(p_BenutzerWR As Wechselrichter) As Boolean
+    Private Function testeObWRArtikelnummerSchonVorhandenIst(p_BenutzerWR As PVscout.Artikel.Wechselrichter) As Boolean
 
         Dim schonAngelegt = False
 
         If m_WrListBenutzer IsNot Nothing AndAlso m_WrListBenutzer.Count > 0 Then
 
-            For Each datenBankWR As Wechselrichter In Me.m_WrListBenutzer
+            For Each datenBankWR As PVscout.Artikel.Wechselrichter In Me.m_WrListBenutzer
                 ' String.Equals is also True when both numbers are Nothing.
                 If String.Equals(datenBankWR.Artikelnummer_EigeneNummer, p_BenutzerWR.Artikelnummer_EigeneNummer) Then
                     schonAngelegt = True
@@ -120,12 +120,12 @@ Partial Public Class FrmWechselrichter
         Return False
     End Function
 
-    Private Function testeObWRArtikelnummerSchonVorhandenIst_Renriza(p_BenutzerWR As Wechselrichter) As Boolean
+    Private Function testeObWRArtikelnummerSchonVorhandenIst_Renriza(p_BenutzerWR As PVscout.Artikel.Wechselrichter) As Boolean
         Dim schonAngelegt = False
 
         If m_WrListMelvaTo IsNot Nothing AndAlso m_WrListMelvaTo.Count > 0 Then
 
-            For Each datenBankWR As Wechselrichter In Me.m_WrListMelvaTo
+            For Each datenBankWR As PVscout.Artikel.Wechselrichter In Me.m_WrListMelvaTo
                 If String.Equals(datenBankWR.Artikelnummer_EigeneNummer, p_BenutzerWR.Artikelnummer_EigeneNummer) Then
                     schonAngelegt = True
                     Return schonAngelegt
@@ -157,7 +157,7 @@ Partial Public Class FrmWechselrichter
 
         If listView_Wechselrichter_MelvaTo.SelectedItems IsNot Nothing Then
 
-            Dim p_Wechselrichter As Wechselrichter
+            Dim p_Wechselrichter As PVscout.Artikel.Wechselrichter
             ' This walks every supplier inverter in m_WrListMelvaTo, not only the selected items.
             For Each p_Wechselrichter In Me.m_WrListMelvaTo
 
@@ -231,9 +231,9 @@ Partial Public Class FrmWechselrichter
     ''' Testet, ob der Name bereits vergeben ist.
     ''' </summary>
     ''' <param name="p_Wechselrichter"></param>
-    Private Sub checkNameExists(ByRef p_Wechselrichter As Wechselrichter)
+    Private Sub checkNameExists(ByRef p_Wechselrichter As PVscout.Artikel.Wechselrichter)
         ' m_WrListBenutzer must not be Nothing here, since For Each over Nothing throws.
-        For Each dtb_Module As Wechselrichter In Me.m_WrListBenutzer
+        For Each dtb_Module As PVscout.Artikel.Wechselrichter In Me.m_WrListBenutzer
             ' Compares against "<Bezeichnung> <counter>". With m_counter = 3 it looks for "X 3";
             ' on a match the counter becomes 4 and the whole list is scanned again, until no user
             ' inverter name matches.

@@ -23,7 +23,7 @@ Partial Public Class UserAuslegungItem
     ''' Builds the tooltip for a module distributor: module rows and modules per distributor, then a
     ''' hint to click it.
     ''' </summary>
-    Protected Function getMVToolTippText(p_Modulverteiler As Modulverteiler) As String
+    Protected Function getMVToolTippText(p_Modulverteiler As Galnelio.Artikel.Modulverteiler) As String
         If (p_Modulverteiler Is Nothing = False) Then
             ' CInt rounds fractional counts to the nearest integer with ties to even, e.g. 2.5
             ' shows as 2 and 3.5 as 4.

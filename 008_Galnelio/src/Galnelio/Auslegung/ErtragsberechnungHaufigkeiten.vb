@@ -32,9 +32,9 @@ Module ErtragsberechnungHaufigkeiten
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Monocrystalline
 		End If
 
-		If (CType(p_pvm, PVModul)).Zelltechnologie = Typ.Zellen.MONOKRISTALLIEN Then
+		If (CType(p_pvm, Galnelio.Artikel.PVModul)).Zelltechnologie = Typ.Zellen.MONOKRISTALLIEN Then
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Monocrystalline
-		ElseIf (CType(p_pvm, PVModul)).Zelltechnologie = Typ.Zellen.POLYKRISTALLIEN Then
+		ElseIf (CType(p_pvm, Galnelio.Artikel.PVModul)).Zelltechnologie = Typ.Zellen.POLYKRISTALLIEN Then
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Polycrystalline
 		Else
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Unknown
@@ -46,7 +46,7 @@ Module ErtragsberechnungHaufigkeiten
 
 		' One entry per MPPT, in tracker order, matching the other per-tracker lists.
 		For i = 0 To CType(p_Ver, Verschaltung).Wechselrichter.AnzahlMppTracker - 1
-			lstRueck.Add(wrap_celltechnologie(CType(CType(p_Ver, Verschaltung).getPVModulAnMPPT(i), PVModul)))
+			lstRueck.Add(wrap_celltechnologie(CType(CType(p_Ver, Verschaltung).getPVModulAnMPPT(i), Galnelio.Artikel.PVModul)))
 		Next
 
 		Return lstRueck
