@@ -32,6 +32,7 @@ Namespace Galnelio.Auslegung
         Public Property AdapterStufe As Galnelio.Auslegung.Stufe.Adapter
         Public Property DCFreischalterStufe As Galnelio.Auslegung.Stufe.Freischalter
         Public Property Reduzierungskasten As Galnelio.Auslegung.Stufe.Reduzierer
+        Public Property DCOptimierer As Galnelio.Auslegung.Stufe.DCOptimierer
 
         ''' <summary>
         ''' Die Anschlussklemmen unter dem Namen, unter dem KonvertToVerschaltung sie setzt.
