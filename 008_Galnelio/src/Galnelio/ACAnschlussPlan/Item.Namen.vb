@@ -61,6 +61,43 @@ Partial Public Class Item
         End Get
     End Property
 
+    ' Die Namen, unter denen ModPVscout.61 die Leitung eines Eintrags setzt.
+    Public Property m_Kabelmaterial As Galnelio.Typ.Kabelmaterial
+        Get
+            Return KabelMaterial
+        End Get
+        Set(value As Galnelio.Typ.Kabelmaterial)
+            KabelMaterial = value
+        End Set
+    End Property
+
+    Public Property m_KabelVerlegeart As Galnelio.Typ.KabelVerlegeart
+        Get
+            Return KabelVerlegeart
+        End Get
+        Set(value As Galnelio.Typ.KabelVerlegeart)
+            KabelVerlegeart = value
+        End Set
+    End Property
+
+    Public Property m_Kabellaenge_m As Decimal
+        Get
+            Return KabelLaenge_m
+        End Get
+        Set(value As Decimal)
+            KabelLaenge_m = value
+        End Set
+    End Property
+
+    Public Property m_Spannungsabfall As Decimal
+        Get
+            Return Spannungsabfall_prozent
+        End Get
+        Set(value As Decimal)
+            Spannungsabfall_prozent = value
+        End Set
+    End Property
+
 End Class
 
 End Namespace

@@ -72,6 +72,51 @@ Partial Public Class ItemWechselrichter
         End Set
     End Property
 
+    ' Die Namen, unter denen ModPVscout.61 die Phasen und die Unterverteilung eines
+    ' Wechselrichters setzt und liest.
+    Public Property m_Phase1 As Boolean
+        Get
+            Return AnPhase1
+        End Get
+        Set(value As Boolean)
+            AnPhase1 = value
+        End Set
+    End Property
+
+    Public Property m_Phase2 As Boolean
+        Get
+            Return AnPhase2
+        End Get
+        Set(value As Boolean)
+            AnPhase2 = value
+        End Set
+    End Property
+
+    Public Property m_Phase3 As Boolean
+        Get
+            Return AnPhase3
+        End Get
+        Set(value As Boolean)
+            AnPhase3 = value
+        End Set
+    End Property
+
+    ''' <summary>True, wenn der Wechselrichter an mindestens einer Phase hängt.</summary>
+    Public ReadOnly Property IstBeschaltet As Boolean
+        Get
+            Return istAngeschlossen()
+        End Get
+    End Property
+
+    Public Property m_UnterverteilungID As Integer
+        Get
+            Return Unterverteilung
+        End Get
+        Set(value As Integer)
+            Unterverteilung = value
+        End Set
+    End Property
+
 End Class
 
 End Namespace
