@@ -199,5 +199,115 @@ Partial Public Class UserAuslegungItem
         End Get
     End Property
 
+    ' Die Leitungen zwischen den Stufen (Linie01 .. Linie45, picKabel01 .. picKabel45, die
+    ' Verkabelungsbilder von Stufe zu Stufe) und die Bauteile 1 bis 3 unter den Namen der Verkabelungszeile.
+    Protected ReadOnly Property Linie01 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe01
+        End Get
+    End Property
+
+    Protected ReadOnly Property Linie12 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe12
+        End Get
+    End Property
+
+    Protected ReadOnly Property Linie23 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe23
+        End Get
+    End Property
+
+    Protected ReadOnly Property Linie34 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe34
+        End Get
+    End Property
+
+    Protected ReadOnly Property Linie45 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe45
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKabel01 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe01
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKabel12 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe12
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKabel23 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe23
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKabel34 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe34
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKabel45 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe45
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungWRbisDCTrennschalter As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe01
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungDCTrennschalterbisMV1 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe12
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungMV1bisMV2 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe23
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungMV2bisYStecker As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe34
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungYSteckerbisPV As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe45
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKomponente1 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe1
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKomponente2 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe2
+        End Get
+    End Property
+
+    Protected ReadOnly Property picKomponente3 As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe3
+        End Get
+    End Property
+
 End Class
 End Namespace
