@@ -90,6 +90,7 @@ Partial Public Class Verschaltung : Implements System.Xml.Serialization.IXmlSeri
             If Me.Reduzierungskasten IsNot Nothing Then .Reduzierungskasten = Me.Reduzierungskasten.KonvertiereZuRZS()
 
             .VerschaltungsLeistungsfaktor_cosPhi = Me.LeistungsfaktorCosPhi_absolut
+            .BerechneteVerschaltung = Me
         End With
 
 
