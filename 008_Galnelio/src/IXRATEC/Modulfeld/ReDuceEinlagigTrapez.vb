@@ -186,6 +186,10 @@ Public Class ReDuceEinlagigTrapez
 
 #Region "Konstruktoren"
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Fields are created only inside this class, by the grouping method.
     ''' </summary>

@@ -285,6 +285,10 @@ Partial Public Class ReJectBaSuedAufstaenderung
     End Sub
 
 #Region "Konstrukoren"
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so fields of this type are created only by the grouping function below.
     ''' </summary>

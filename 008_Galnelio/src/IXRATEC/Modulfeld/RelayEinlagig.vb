@@ -13,6 +13,10 @@ Namespace IXRATEC.Modulfeld
     Public Class RelayEinlagig
         Inherits StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so instances come only from the grouping in erzeugeZusammenGefassteModulFelder.
         ''' </summary>

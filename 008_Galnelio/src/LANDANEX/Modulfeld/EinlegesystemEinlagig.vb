@@ -245,6 +245,10 @@ Public Class EinlegesystemEinlagig
 
 #Region "Konstruktor"
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' This constructor is private, so fields are created only by
     ''' erzeugeZusammenGefassteModulFelder.

@@ -6,6 +6,10 @@ Namespace LANDANEX.Modulfeld
 Partial Public Class EinlegesystemZweilagig
     Inherits PVscout.Gestellsystem.StatischesModulfeld
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private m_GrundSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
     Private m_EinlegeSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
     Private m_BefestigungsPunkte As List(Of RafterPoint)

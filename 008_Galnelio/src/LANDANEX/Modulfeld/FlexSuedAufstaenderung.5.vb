@@ -27,6 +27,10 @@ Namespace LANDANEX.Modulfeld
             Schienen.AddRange(p_schienen)
         End Sub
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so fields of this type are created from inside the class, as in
         ''' erzeugeZusammenGefassteModulFelder.

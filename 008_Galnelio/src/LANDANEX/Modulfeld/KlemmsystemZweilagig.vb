@@ -20,6 +20,10 @@ Namespace LANDANEX.Modulfeld
         Private m_ModultraegerSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Instances are created only by the field grouping in erzeugeZusammenGefassteModulFelder.
         ''' </summary>

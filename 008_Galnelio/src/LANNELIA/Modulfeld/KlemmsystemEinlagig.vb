@@ -342,6 +342,10 @@ Namespace LANNELIA.Modulfeld
             End Get
         End Property
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so instances are only created by the grouping method of this class.
         ''' </summary>

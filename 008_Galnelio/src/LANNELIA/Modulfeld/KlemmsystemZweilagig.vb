@@ -9,6 +9,10 @@ Namespace LANNELIA.Modulfeld
     Partial Public Class KlemmsystemZweilagig
         Inherits PVscout.Gestellsystem.StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Private Sub New(ByVal p_Module As List(Of Dachzeichnung.Controls.PVModul), p_Roofelemente As Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub

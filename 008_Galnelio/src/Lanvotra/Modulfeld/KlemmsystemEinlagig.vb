@@ -187,6 +187,10 @@ Public Class KlemmsystemEinlagig
 
 #Region " >> Konstruktor "
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so fields of this type are only created by erzeugeZusammenGefassteModulFelder.
     ''' </summary>

@@ -624,6 +624,10 @@ Namespace Lanvotra.Modulfeld
 
 #Region "Shared"
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Private Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub

@@ -78,6 +78,10 @@ Public Class Aufstaenderung
         Me.Schienen.AddRange(p_schienen)
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so fields are only built by erzeugeZusammenGefassteModulFelder.
     ''' </summary>

@@ -195,6 +195,10 @@ Namespace MiveTro.Modulfeld
             End Get
         End Property
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Fields are created only through erzeugeZusammenGefassteModulFelder, one per connected
         ''' group of modules.

@@ -214,6 +214,10 @@ Public Class KlemmsystemZweilagig
 #End Region
 
 #Region "Eigenschaften, Parameter und Funktionen für das Bilden aller Schienen, die für die Befestigung notwendigen Sind"
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Instances are only created by erzeugeZusammenGefassteModulFelder in this class, one per
     ''' connected group of modules.

@@ -19,6 +19,10 @@ Namespace Obrotor.Modulfeld
 
         Dim m_ModultraegerVormontiert As Boolean
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Private Sub New(p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, p_artikelOption As Ballastberechnung.ArtikelOption, p_ModultraegerVormontiert As Boolean)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
             m_artikelOption = p_artikelOption

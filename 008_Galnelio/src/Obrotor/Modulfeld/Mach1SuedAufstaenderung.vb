@@ -80,6 +80,10 @@ Public Class Mach1SuedAufstaenderung
         REIV.AddRange(RoofElemente.ListeBuegel)
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private Sub New(p_Module As List(Of PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, p_artikelOption As Obrotor.Ballastberechnung.ArtikelOption, p_ModultraegerVormontiert As Boolean)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         m_artikelOption = p_artikelOption

@@ -10,6 +10,10 @@ Public Class Trapez
 
 
 #Region "Konstruktoren"
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' The constructor is private; fields are created only by the grouping functions below, and
     ''' clamp counts start at zero.

@@ -55,6 +55,10 @@ Namespace RALLATIX.Modulfeld
             End Set
         End Property
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private: instances are made only inside this class, by the grouping in
         ''' erzeugeZusammenGefassteModulFelder.

@@ -59,6 +59,10 @@ Partial Public Class KlemmenEinlagig
         r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.anzahlBefestigungsmittel
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub

@@ -172,6 +172,10 @@ Namespace Renvotro.Modulfeld
 
 #Region "Konstruktoren"
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private: fields are created only through erzeugeZusammenGefassteModulFelder.
         ''' </summary>

@@ -32,6 +32,10 @@ Namespace Renvotro.Modulfeld
 
 #Region "Konstruktor"
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so fields of this type are only created by erzeugeZusammenGefassteModulFelder
         ''' below.

@@ -10,6 +10,10 @@ Namespace Renvotro.Modulfeld
         Private m_ModultraegerSchienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
         Private m_BefestigungsPunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so instances come only from erzeugeZusammenGefassteModulFelder.
         ''' </summary>

@@ -332,6 +332,10 @@ Namespace Renvotro.Modulfeld
         End Sub
 
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Erstellt eine Instanz der Klasse KlemmsystemZweilagigChronos. Vom Typ Statisches Modulfeld
         ''' </summary>

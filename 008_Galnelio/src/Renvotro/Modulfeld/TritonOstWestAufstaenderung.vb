@@ -9,6 +9,10 @@ Namespace Renvotro.Modulfeld
 
         Private m_Schienen As List(Of Rail)
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Protected Sub New(ByVal p_Module As List(Of PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub

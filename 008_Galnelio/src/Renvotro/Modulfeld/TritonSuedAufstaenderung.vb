@@ -114,6 +114,10 @@ Namespace Renvotro.Modulfeld
 
 #Region "Constructor"
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Konstruktor
         ''' </summary>

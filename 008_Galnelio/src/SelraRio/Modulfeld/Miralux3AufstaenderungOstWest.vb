@@ -54,6 +54,10 @@ Namespace SelraRio.Modulfeld
             End Get
         End Property
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Instances are created by erzeugeZusammenGefassteModulFelder, one per connected group of
         ''' units.

@@ -9,6 +9,10 @@ Namespace Welvotia.Modulfeld
 		Private m_BuegelOben As List(Of Galnelio.Dachzeichnung.Controls.Buegel)
 		Private m_Verblechung As List(Of Galnelio.Dachzeichnung.Controls.Verblechung)
 
+		Public Sub New()
+			MyBase.New()
+		End Sub
+
 		Private Sub New(p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
 			MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
 		End Sub

@@ -239,6 +239,10 @@ Public Class Einlagig
     End Property
 
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' The constructor is private, so fields are created only through
     ''' erzeugeZusammenGefassteModulFelder.

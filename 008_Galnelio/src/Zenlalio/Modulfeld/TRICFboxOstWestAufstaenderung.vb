@@ -19,6 +19,10 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     Private m_Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
     Private m_Stuetzen As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub

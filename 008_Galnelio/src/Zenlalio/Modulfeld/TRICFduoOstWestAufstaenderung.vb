@@ -14,6 +14,10 @@ Namespace Zenlalio.Modulfeld
 
         'Guts 1115 Bekannt: Bei TRICF nur Quer von Zenlalio
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
             MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
         End Sub

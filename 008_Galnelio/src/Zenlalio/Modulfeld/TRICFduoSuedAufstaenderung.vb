@@ -160,6 +160,10 @@ Namespace Zenlalio.Modulfeld
         End Sub
 #End Region
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so instances can only be created from within this class.
         ''' </summary>

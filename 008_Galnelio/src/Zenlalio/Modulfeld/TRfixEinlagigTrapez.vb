@@ -144,6 +144,10 @@ Public Class TRfixEinlagigTrapez
         End Get
     End Property
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Fields are created only through erzeugeZusammenGefassteModulFelder.
     ''' </summary>

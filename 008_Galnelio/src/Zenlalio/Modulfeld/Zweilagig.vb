@@ -83,6 +83,10 @@ Partial Public Class Zweilagig
 
 #Region "Construktor"
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so instances can only be created from inside this class.
     ''' </summary>

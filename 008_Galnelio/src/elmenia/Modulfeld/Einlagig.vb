@@ -248,6 +248,10 @@ Namespace elmenia.Modulfeld
                 Return DirectCast(DatenZeichnung.BaseGestellsystem, PVscout.BaseGestellsystem.elmenia)
             End Get
         End Property
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private constructor: fields are only created through erzeugeZusammenGefassteModulFelder.
         ''' </summary>

@@ -227,6 +227,10 @@ KeinUntererNachbar:
         Schienen.AddRange(p_schienen)
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
 

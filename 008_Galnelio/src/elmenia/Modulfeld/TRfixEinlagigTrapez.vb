@@ -148,6 +148,10 @@ Namespace elmenia.Modulfeld
             End Get
         End Property
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Private, so fields are created only by the grouping function below.
         ''' </summary>

@@ -351,6 +351,10 @@ Partial Public Class Zweilagig
 
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so new instances can only be created from within this class.
     ''' </summary>

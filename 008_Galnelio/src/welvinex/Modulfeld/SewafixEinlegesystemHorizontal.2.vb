@@ -108,6 +108,10 @@ Partial Public Class SewafixEinlegeSystemHorizontal
 
 #Region "Constructors"
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Gestellsystem wird angelegt, nur um auf die Eigenschaften des Gestellsystems zugreifen zu können.
     ''' </summary>

@@ -100,6 +100,10 @@ Partial Public Class WasefixEinlegeSystemVertikal
         End Get
     End Property
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Private, so instances can only be created inside this class.
     ''' </summary>
