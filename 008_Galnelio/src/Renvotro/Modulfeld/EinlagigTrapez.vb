@@ -386,8 +386,8 @@ abbruchOberen:
             For Each _Schiene In Schienen
                 Dim listeDk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = _
                         (From dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In RoofElemente.GesamteDachkonstruktionAufDach _
-                         Where Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.left_cm)) OrElse _
-                               Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.right_cm)) _
+                         Where Galnelio.Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.left_cm)) OrElse _
+                               Galnelio.Dachzeichnung.modDachzeichnung.between(_Schiene.Left_cm, _Schiene.Right_cm, CDbl(dk.right_cm)) _
                         Order By dk.left_cm Select dk).ToList()
 
                 Dim listeBleidk As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion) = (From dk In listeDk Where dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH Select dk).ToList()
@@ -619,7 +619,7 @@ abbruchOberen:
             Dim faktor As Single = RoofElemente.GetFactor()
             Dim listeSchienen As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
             For Each ModulSpalte In ModulSpaltenVonLinks.Keys
-                For Each ms In ModulSpaltenVonLinks(ModulSpalte)
+                For Each ms As Galnelio.Dachzeichnung.Controls.ModulSpalte In ModulSpaltenVonLinks(ModulSpalte)
                     For Each pv_Modul In ms.PVModule
                         ' The top is kept at 0 or below the roof edge. The bottom piece never ends
                         ' past the bottom edge of the roof.
