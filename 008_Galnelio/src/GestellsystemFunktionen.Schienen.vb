@@ -251,7 +251,7 @@ Partial Module GestellsystemFunktionen
         End If
 
         Dim breite_cm As Single = Convert.ToSingle(Schienenbreite_m * 100)
-        For Each linie In linien
+        For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In linien
             For Each abschnitt As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
                 Dim position As PointF
                 Dim groesse As SizeF
