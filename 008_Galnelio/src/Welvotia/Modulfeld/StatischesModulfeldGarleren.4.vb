@@ -32,43 +32,43 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     If Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Me.getQuerlattung(modul) IsNot Nothing Then
 
                         If modul.HatLinkeNachbarn AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) IsNot Nothing Then
-                            Me.SetzeBuegelStehend(New PointF(modul.LinkeKante, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                            Me.SetzeBuegelStehend(New PointF(modul.Left_cm, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         Else
-                            Dim linksOben As Double = modul.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                            Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                             ' With no battened left neighbour, the bracket is centred on the edge
                             ' and then moved 6 inward. For example, edge 200 with bracket width 10
                             ' gives 201.
-                            Me.SetzeBuegelStehend(New PointF(CSng(linksOben) + 6, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                            Me.SetzeBuegelStehend(New PointF(CSng(linksOben) + 6, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         End If
 
                         If modul.HatRechteNachbarn AndAlso Me.getQuerlattung(modul.RechteNachbarn(0)) IsNot Nothing Then
                             ' A battened right neighbour shares the edge, so the bracket sits a
                             ' full bracket width inside this module's right edge.
-                            Me.SetzeBuegelStehend(New PointF(modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                            Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         Else
-                            Me.SetzeBuegelStehend(New PointF(modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 - 6, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                            Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 - 6, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         End If
 
                     ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso modul.HatLinkeNachbarn AndAlso Not modul.LinkeNachbarn(0).IstPlatzhalter AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) Is Nothing Then
 
-                        Dim linksOben As Double = modul.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
-                        Me.SetzeBuegelStehend(New PointF(linksOben, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                        Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                        Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
                     ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.HatLinkeNachbarn Then
 
-                        Dim linksOben As Double = modul.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
-                        Me.SetzeBuegelStehend(New PointF(linksOben, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                        Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                        Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
                     ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.HatRechteNachbarn Then
 
-                        Dim rechtsOben As Double = modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
-                        Me.SetzeBuegelStehend(New PointF(rechtsOben, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
+                        Dim rechtsOben As Double = modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                        Me.SetzeBuegelStehend(New PointF(rechtsOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
                     ElseIf Not Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter Then
 
                         Dim AnzahlOben As Integer = 1 + Me.ZusatzbuegelHauptdach
-                        Dim positionOben As Double = modul.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
-                        Dim oben As Double = modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2
+                        Dim positionOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                        Dim oben As Double = modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2
                         ' Spacing comes from the module type's width, not from this module's
                         ' edges. For example, a width of 1.0 with 2 brackets gives 50.
                         Dim abstandOben As Double = Me.DatenZeichnung.GetModulGroesse(Me.Modultyp).Width * 100 / AnzahlOben
@@ -85,7 +85,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                                 If Not modul.HatLinkeNachbarn OrElse Not modul.LinkeNachbarn(0).IstPlatzhalter Then
                                     Me.SetzeBuegelStehend(New PointF(positionOben, oben), BuegelVariante.Steg)
                                 End If
-                                Me.SetzeBuegelStehend(New PointF(modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, oben), BuegelVariante.Steg)
+                                Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, oben), BuegelVariante.Steg)
                             End If
                             positionOben += abstandOben
                         Next
@@ -93,7 +93,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     End If
 
                     If Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter Then
-                        Me.setzeZusaetzlicheProfilBuegelOben(modul, modul.ObereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2)
+                        Me.setzeZusaetzlicheProfilBuegelOben(modul, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2)
                     End If
 
                     '----------------------------------------------------------------------------
@@ -120,8 +120,8 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     ' For example, a width of 1.0 with 3 brackets gives a spacing of 33.3 from the
                     ' left edge.
                     Dim Buegelabstand As Double = Me.DatenZeichnung.GetModulGroesse(Me.Modultyp).Width * 100 / AnzahlBuegel
-                    Dim linksUnten As Double = modul.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
-                    Dim unten As Double = modul.UntereKante - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2
+                    Dim linksUnten As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
+                    Dim unten As Double = modul.Bottom_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2
 
                     For BuegelIndex As Integer = 0 To AnzahlBuegel - 1
                         If BuegelIndex = 0 Then
@@ -130,7 +130,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                             Me.SetzeBuegelStehend(New PointF(linksUnten, unten), BuegelVariante.Doppelsteg)
                         Else
                             Me.SetzeBuegelStehend(New PointF(linksUnten, unten), BuegelVariante.Doppelsteg)
-                            Me.SetzeBuegelStehend(New PointF(modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, unten), BuegelVariante.Normal)
+                            Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, unten), BuegelVariante.Normal)
                         End If
                         linksUnten += Buegelabstand
                     Next
@@ -138,7 +138,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     ' With a single bracket the loop only sets the left one, so the last module in
                     ' a row still needs its right-edge bracket.
                     If AnzahlBuegel - 1 = 0 AndAlso modul.RechteNachbarn.Count = 0 Then
-                        Me.SetzeBuegelStehend(New PointF(modul.RechteKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, unten), BuegelVariante.Normal)
+                        Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, unten), BuegelVariante.Normal)
                     End If
 
                 Next
@@ -176,7 +176,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
             ' a 100 cm width with 2 posts gives a spacing of 33.3, so posts sit at +33.3 and
             ' +66.7.
             Dim Profilabstand_cm As Double = Me.DatenZeichnung.GetModulGroesse(Me.Modultyp).Width * 100 / (AnzahlPfosten + 1)
-            Dim x_cm As Double = m.LinkeKante - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 + Profilabstand_cm
+            Dim x_cm As Double = m.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 + Profilabstand_cm
 
             For PfostenIndex As Integer = 0 To AnzahlPfosten - 1
                 Me.SetzeBuegelStehend(New PointF(x_cm, ObereKante_cm), BuegelVariante.Normal)

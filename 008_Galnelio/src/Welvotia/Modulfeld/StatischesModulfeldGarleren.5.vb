@@ -85,22 +85,22 @@ Namespace Welvotia.Modulfeld
             rechts = False
 
             ' Modul liegt am oberen Rand
-            If p_pvm.Oberkante * 10 < Me.Modulabstand_Piste * 1000 Then
+            If p_pvm.Top_cm * 10 < Me.Modulabstand_Piste * 1000 Then
                 oben = True
             End If
 
             ' Modul liegt am unteren Rand
-            If p_pvm.Unterkante * 10 > Me.RoofElemente.DachHoehe - Me.Modulabstand_Piste * 1000 Then
+            If p_pvm.Bottom_cm * 10 > Me.RoofElemente.DachHoehe - Me.Modulabstand_Piste * 1000 Then
                 unten = True
             End If
 
             ' Modul liegt am linken Rand
-            If p_pvm.LinkeKante * 10 < Me.Modulabstand_Seite * 1000 Then
+            If p_pvm.Left_cm * 10 < Me.Modulabstand_Seite * 1000 Then
                 links = True
             End If
 
             ' Modul liegt am rechten Rand
-            If p_pvm.RechteKante * 10 > Me.Dach.RasterSize.Width - Me.Modulabstand_Seite * 1000 Then
+            If p_pvm.Right_cm * 10 > Me.Dach.RasterSize.Width - Me.Modulabstand_Seite * 1000 Then
                 rechts = True
             End If
 
@@ -285,11 +285,11 @@ Namespace Welvotia.Modulfeld
 
                     ' For the top-left corner, three pieces are placed: a connection plate above,
                     ' a drain corner to the left and a corner plate diagonally outside.
-                    Verblechung.Add(getVerblechung(New PointF(pvm.LinkeKante, pvm.Oberkante - Me.AnschlussblechObenLinks.Height), Me.AnschlussblechObenLinks, ArtDerVerblechung.AnschlussblechObenLinks, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Left_cm, pvm.Top_cm - Me.AnschlussblechObenLinks.Height), Me.AnschlussblechObenLinks, ArtDerVerblechung.AnschlussblechObenLinks, nachbarIDs))
 
-                    Verblechung.Add(getVerblechung(New PointF(pvm.LinkeKante - Me.AblaufanschlageckeLinks.Width, pvm.Oberkante), Me.AblaufanschlageckeLinks, ArtDerVerblechung.AblaufanschlageckeLinks, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Left_cm - Me.AblaufanschlageckeLinks.Width, pvm.Top_cm), Me.AblaufanschlageckeLinks, ArtDerVerblechung.AblaufanschlageckeLinks, nachbarIDs))
 
-                    Verblechung.Add(getVerblechung(New PointF(pvm.LinkeKante - Me.EckblechObenLinks.Width, pvm.Oberkante - Me.EckblechObenLinks.Height), Me.EckblechObenLinks, ArtDerVerblechung.EckblechObenLinks, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Left_cm - Me.EckblechObenLinks.Width, pvm.Top_cm - Me.EckblechObenLinks.Height), Me.EckblechObenLinks, ArtDerVerblechung.EckblechObenLinks, nachbarIDs))
 
                 End If
 
@@ -297,11 +297,11 @@ Namespace Welvotia.Modulfeld
                 If pvm.RechteNachbarn.Count = 0 AndAlso pvm.ObereNachbarn.Count = 0 Then
 
                     ' Subtracting the width makes the plate end flush with the right edge.
-                    Verblechung.Add(getVerblechung(New PointF(pvm.RechteKante - Me.AnschlussblechObenRechts.Width, pvm.Oberkante - Me.AnschlussblechObenRechts.Height), Me.AnschlussblechObenRechts, ArtDerVerblechung.AnschlussblechObenRechts, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Right_cm - Me.AnschlussblechObenRechts.Width, pvm.Top_cm - Me.AnschlussblechObenRechts.Height), Me.AnschlussblechObenRechts, ArtDerVerblechung.AnschlussblechObenRechts, nachbarIDs))
 
-                    Verblechung.Add(getVerblechung(New PointF(pvm.RechteKante, pvm.Oberkante), Me.AblaufanschlageckeRechts, ArtDerVerblechung.AblaufanschlageckeRechts, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Right_cm, pvm.Top_cm), Me.AblaufanschlageckeRechts, ArtDerVerblechung.AblaufanschlageckeRechts, nachbarIDs))
 
-                    Verblechung.Add(getVerblechung(New PointF(pvm.RechteKante, pvm.Oberkante - Me.AblaufblechUntendrunter.Height), Me.AblaufblechUntendrunter, ArtDerVerblechung.AblaufblechUntendrunter, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Right_cm, pvm.Top_cm - Me.AblaufblechUntendrunter.Height), Me.AblaufblechUntendrunter, ArtDerVerblechung.AblaufblechUntendrunter, nachbarIDs))
 
                 End If
 
@@ -310,7 +310,7 @@ Namespace Welvotia.Modulfeld
 
                     ' Only modules with both side neighbours get this plate; edge modules get the
                     ' corner pieces above instead.
-                    Verblechung.Add(getVerblechung(New PointF(pvm.LinkeKante, pvm.Oberkante - Me.AnschlussblechOben.Height), Me.AnschlussblechOben, ArtDerVerblechung.AnschlussblechOben, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Left_cm, pvm.Top_cm - Me.AnschlussblechOben.Height), Me.AnschlussblechOben, ArtDerVerblechung.AnschlussblechOben, nachbarIDs))
 
                 End If
 
@@ -319,7 +319,7 @@ Namespace Welvotia.Modulfeld
 
                     ' This excludes the top-left case by ObereNachbarn count, so a module without
                     ' a left neighbour gets exactly one left drain corner.
-                    Verblechung.Add(getVerblechung(New PointF(pvm.LinkeKante - Me.AblaufanschlageckeLinks.Width, pvm.Oberkante), Me.AblaufanschlageckeLinks, ArtDerVerblechung.AblaufanschlageckeLinks, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Left_cm - Me.AblaufanschlageckeLinks.Width, pvm.Top_cm), Me.AblaufanschlageckeLinks, ArtDerVerblechung.AblaufanschlageckeLinks, nachbarIDs))
 
                 End If
 
@@ -328,7 +328,7 @@ Namespace Welvotia.Modulfeld
 
                     ' This excludes the top-right case by ObereNachbarn count, so a module without
                     ' a right neighbour gets exactly one right drain corner.
-                    Verblechung.Add(getVerblechung(New PointF(pvm.RechteKante, pvm.Oberkante), Me.AblaufanschlageckeRechts, ArtDerVerblechung.AblaufanschlageckeRechts, nachbarIDs))
+                    Verblechung.Add(getVerblechung(New PointF(pvm.Right_cm, pvm.Top_cm), Me.AblaufanschlageckeRechts, ArtDerVerblechung.AblaufanschlageckeRechts, nachbarIDs))
 
                 End If
 

@@ -110,7 +110,7 @@ Partial Public Class Zweilagig
 
                 ' Both comparisons are strict, so a module whose edge lies exactly on the support
                 ' line is not part of its column.
-                Dim moduleInSpaltenGruppe As List(Of PVModul) = PvModule.FindAll(Function(pv) ((pv.rightInCM > missbrauch.leftInCM AndAlso pv.leftInCM < missbrauch.leftInCM))) 'Module finden, die zur gerade zu bearbeitenden Spalte gehören.
+                Dim moduleInSpaltenGruppe As List(Of PVModul) = PvModule.FindAll(Function(pv) ((pv.Right_cm > missbrauch.leftInCM AndAlso pv.Left_cm < missbrauch.leftInCM))) 'Module finden, die zur gerade zu bearbeitenden Spalte gehören.
 
                 'Für die Spalte muss eine Liste mit Strecken gebildet werden, die erklären, welche Bereiche der Spalte ein Modul bedeckt.
                 If moduleInSpaltenGruppe.Count <> 0 Then

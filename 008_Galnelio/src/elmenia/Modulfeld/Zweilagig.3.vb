@@ -87,7 +87,7 @@ Partial Public Class Zweilagig
                 ' Takes modules whose left edge lies up to 0.5 cm right of the member, or whose
                 ' right edge sits exactly at half the member width. BreiteDachkonstruktion_m × 50
                 ' is half the width in cm.
-                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) ((module1.leftInCM >= dachkonstruktion.leftInCM And module1.leftInCM <= dachkonstruktion.leftInCM + 0.5) Or (module1.rightInCM <= dachkonstruktion.leftInCM + BreiteDachkonstruktion_m * 50 And module1.rightInCM >= dachkonstruktion.leftInCM + BreiteDachkonstruktion_m * 50)))
+                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) ((module1.Left_cm >= dachkonstruktion.leftInCM And module1.Left_cm <= dachkonstruktion.leftInCM + 0.5) Or (module1.Right_cm <= dachkonstruktion.leftInCM + BreiteDachkonstruktion_m * 50 And module1.Right_cm >= dachkonstruktion.leftInCM + BreiteDachkonstruktion_m * 50)))
 
                 If myPVs.Count = 0 Then
                     Continue For
@@ -139,7 +139,7 @@ Partial Public Class Zweilagig
 
                 ' Takes modules whose bottom lies up to 0.5 cm below the member top, or whose top
                 ' lies within half the member width on either side.
-                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) ((module1.bottomInCM >= dachkonstruktion.topInCM And module1.bottomInCM <= dachkonstruktion.topInCM + 0.5) Or (module1.topInCM <= dachkonstruktion.topInCM + BreiteDachkonstruktion_m * 50 And module1.topInCM >= dachkonstruktion.topInCM - BreiteDachkonstruktion_m * 50)))
+                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) ((module1.Bottom_cm >= dachkonstruktion.topInCM And module1.Bottom_cm <= dachkonstruktion.topInCM + 0.5) Or (module1.Top_cm <= dachkonstruktion.topInCM + BreiteDachkonstruktion_m * 50 And module1.Top_cm >= dachkonstruktion.topInCM - BreiteDachkonstruktion_m * 50)))
                 Dim curDKtopInCm = CDbl(dachkonstruktion.top_cm(True))
                 If myPVs.Count = 0 Then
                     Continue For
@@ -234,7 +234,7 @@ Partial Public Class Zweilagig
                 Dim strecken2 As New System.Collections.Generic.List(Of Strecke)
                 Dim myPVs As System.Collections.Generic.IList(Of Controls.PVModul)
 
-                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) (((module1.leftInCM >= x) Or (module1.rightInCM <= x))) OrElse ((module1.leftInCM <= x) And (module1.rightInCM >= x)))
+                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) (((module1.Left_cm >= x) Or (module1.Right_cm <= x))) OrElse ((module1.Left_cm <= x) And (module1.Right_cm >= x)))
 
                 If myPVs.Count = 0 Then
                     Continue For
@@ -305,7 +305,7 @@ Partial Public Class Zweilagig
                 Dim strecken2 As New System.Collections.Generic.List(Of Strecke)
                 Dim myPVs As System.Collections.Generic.IList(Of Controls.PVModul)
 
-                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) (((module1.topInCM >= yEin) Or (module1.bottomInCM <= yEin))) OrElse ((module1.topInCM <= yEin) And (module1.bottomInCM >= yEin)))
+                myPVs = PvModule.FindAll(Function(module1 As Controls.PVModul) (((module1.Top_cm >= yEin) Or (module1.Bottom_cm <= yEin))) OrElse ((module1.Top_cm <= yEin) And (module1.Bottom_cm >= yEin)))
                 myPVs.Clear()
                 For Each mod1 In PvModule
                     ' Takes modules whose top lies no more than 10 cm below the rail line and
