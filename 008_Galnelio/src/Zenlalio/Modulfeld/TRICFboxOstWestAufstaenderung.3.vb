@@ -7,7 +7,6 @@ Namespace Zenlalio.Modulfeld
 Partial Public Class TRICFboxOstWestAufstaenderung
     Inherits PVscout.Gestellsystem.StatischesModulfeld
 #Region "Eigenschaften"
-    Private Property UebersichtBereiche As Dictionary(Of Point, Tuple(Of PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich, Integer))
 #End Region
 #Region "Methoden"
 #Region "Allgemein"

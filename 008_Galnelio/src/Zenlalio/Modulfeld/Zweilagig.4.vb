@@ -378,7 +378,7 @@ Partial Public Class Zweilagig
                     ' -1 means no existing rail was found, so a rail key of exactly -1 would be
                     ' read as none.
                     Dim bereitsTop As Double = -1
-                    For Each ms In UEisenStartUndEndHorizontal
+                    For Each ms As KeyValuePair(Of Double, List(Of Strecke)) In UEisenStartUndEndHorizontal
                         ' An existing rail within one support width (in cm) takes the new segments
                         ' instead of a second rail close by. Example: a width of 0.1 m allows 10
                         ' cm.
@@ -402,7 +402,7 @@ Partial Public Class Zweilagig
                 'unten
                 If Not pv.hatUnterenNachbar AndAlso Not linksU.Contains(pv.ID) Then
                     Dim bereitsBottom As Double = -1
-                    For Each ms In UEisenStartUndEndHorizontal
+                    For Each ms As KeyValuePair(Of Double, List(Of Strecke)) In UEisenStartUndEndHorizontal
                         If Math.Abs(ms.Key - pvBottom) <= BreiteDachkonstruktion_m * 100 Then
                             bereitsBottom = ms.Key
                             Exit For

@@ -154,7 +154,7 @@ Namespace Zenlalio.Modulfeld
                                                                         ModuleAdded_Link))
                             ' After AddRange, the segments of the reused rail are passed through
                             ' bildeStrecken again.
-                            Strecken(NeueStreckeCloseTo) = Dachzeichnung.Strecke.bildeStrecken(
+                            Strecken(NeueStreckeCloseTo) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(
                                 Strecken(NeueStreckeCloseTo))
                         End If
 
@@ -180,7 +180,7 @@ Namespace Zenlalio.Modulfeld
                             Strecken(NeueStreckeCloseTo).AddRange(
                                 GestellsystemFunktionen.streckenSetzenX(PvModule, RightDachKontextRotation, False,
                                                                         ModuleAdded_Right))
-                            Strecken(NeueStreckeCloseTo) = Dachzeichnung.Strecke.bildeStrecken(
+                            Strecken(NeueStreckeCloseTo) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(
                                 Strecken(NeueStreckeCloseTo))
 
                         End If
@@ -312,7 +312,7 @@ Namespace Zenlalio.Modulfeld
                             Strecken_Dk(NeueStreckeCloseTo).AddRange(
                                 GestellsystemFunktionen.streckenSetzenY(PvModule, TopDachKontextRotation, True,
                                                                         ModuleAdded_Oben))
-                            Strecken_Dk(NeueStreckeCloseTo) = Dachzeichnung.Strecke.bildeStrecken(
+                            Strecken_Dk(NeueStreckeCloseTo) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(
                                 Strecken_Dk(NeueStreckeCloseTo))
 
                         End If
@@ -344,7 +344,7 @@ Namespace Zenlalio.Modulfeld
                             Strecken_Dk(NeueStreckeCloseTo).AddRange(
                                 GestellsystemFunktionen.streckenSetzenY(PvModule, BottomDachKontextRotation, False,
                                                                         ModuleAdded_Unten))
-                            Strecken_Dk(NeueStreckeCloseTo) = Dachzeichnung.Strecke.bildeStrecken(
+                            Strecken_Dk(NeueStreckeCloseTo) = Galnelio.Dachzeichnung.Strecke.bildeStrecken(
                                 Strecken_Dk(NeueStreckeCloseTo))
                         End If
                     End If
