@@ -1,0 +1,85 @@
+Namespace Renvotro.GUI
+''' <summary>
+''' Designer-Teil: die Steuerelemente, die der Code dieser Oberfläche benutzt und die kein anderer Teil deklariert.
+''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
+''' </summary>
+Partial Class UserGestellsystem
+    Friend WithEvents cbBemassungOstWest As New Galnelio.Controls.ComboBox
+    Friend WithEvents cboGestellsystem As New Galnelio.Controls.ComboBox
+    Friend WithEvents cbUserDefinedDimension As New Galnelio.Controls.ComboBox
+    Friend WithEvents CheckBox1 As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox2 As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBox3 As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CmbAnstellwinkel As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbArtikel_Haken As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbArtikel_Klemme As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbArtikel_Profil As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbArtikel_Stockschraube As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbGestellsystem As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboDachhaken As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboGestellsystemTyp As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboKlemme As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboSchiene As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboSchieneZweiteLage As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmboSchraube As New Galnelio.Controls.ComboBox
+    Friend WithEvents CmbSchienentyp As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboAnzahlReihen As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboAufstaenderung As New Galnelio.Controls.ComboBox
+    Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
+    Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
+    Friend WithEvents ComboBox4 As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents ComboBox5 As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents ComboBox6 As Galnelio.Controls.ComboBox
+    Friend WithEvents ComboBox7 As Galnelio.Controls.ComboBox
+    Friend WithEvents comboBreite As New Galnelio.Controls.ComboBox
+    Friend WithEvents GroupBox1 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents GroupBox2 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents GroupBox3 As Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents Label1 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label2 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label3 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label4 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label5 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents Label6 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labelAbstand As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelAnzahlReihen As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents labelAufstaederung As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelBefestigung As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents labelGrundProfilArt As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelHersteller As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelMittelklemme As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelQuerschienen As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents LabelSchienen As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents labelTraegerProfilArt As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblSchiene As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblSchieneZweiteLage As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents panelBemassungEinstellung As New Galnelio.Controls.Panel
+    Friend WithEvents PanelFlachdach As New Galnelio.Controls.Panel
+    Friend WithEvents PanelHinweis As New Galnelio.Controls.Panel
+    Friend WithEvents PictureBox1 As Galnelio.Controls.PictureBox
+    Friend WithEvents PictureBox2 As Galnelio.Controls.PictureBox
+    Friend WithEvents PictureBox3 As Galnelio.Controls.PictureBox
+    Friend WithEvents PictureBox4 As Galnelio.Controls.PictureBox
+    Friend WithEvents PictureBox5 As Galnelio.Controls.PictureBox
+    Friend WithEvents pictureGrundProfilArt As New Galnelio.Controls.PictureBox
+    Friend WithEvents pictureTraegerProfilArt As New Galnelio.Controls.PictureBox
+    Friend WithEvents tbAbstandLuftdurchlass_mm As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbAbstandReihe_m As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbBallast_kg_pro_modul As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbBallastRand_kg_pro_modul As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbBeiwert As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbModulhoehe_m As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbRandabstandNord_m As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbRandabstandSued_m As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue4 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue5 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue6 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue7 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue8 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbValue9 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+End Class
+End Namespace
