@@ -65,4 +65,17 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents txtTopographieNeigung As New Galnelio.Controls.TextBox
     Friend WithEvents txtTopographieTurbulenz As New Galnelio.Controls.TextBox
     Friend WithEvents txtTopographieWindgeschwindigkeit As New Galnelio.Controls.TextBox
+    Friend WithEvents txtMass1 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass2 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass3 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass4 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass5 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass6 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass7 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass8 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass9 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass10 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass11 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass12 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtMass13 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

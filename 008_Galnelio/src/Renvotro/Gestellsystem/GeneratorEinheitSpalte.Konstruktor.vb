@@ -1,0 +1,14 @@
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Renvotro.Gestellsystem
+Partial Public Class GeneratorEinheitSpalte
+
+    ''' <summary>
+    ''' Die zusammenhängende Spalte, zu der die übergebene Einheit gehört.
+    ''' </summary>
+    Public Sub New(ByVal p_einheit As IGeneratorEinheit)
+        MyBase.New(p_einheit)
+    End Sub
+
+End Class
+End Namespace
