@@ -278,7 +278,7 @@ Namespace Renvotro.Gestellsystem
             ' One washer per clamp of either kind. For example, 8 end clamps and 12 middle clamps
             ' give 20 washers, even when a clamp article itself was not found.
             If (anzahlMittelklemmen_St + anzahlEndklemmen_St) > 0 Then
-                Dim unterlegscheibe As Galnelio.Artikel.Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(Strings.U8IPZoo1I(485350))
+                Dim unterlegscheibe As Galnelio.Artikel.Artikel = Datenbank.ModDatenbank.GetDatabaseSchrauben(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485350))
                 If unterlegscheibe IsNot Nothing Then
                     stueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, _
                                         anzahlMittelklemmen_St + anzahlEndklemmen_St, _
@@ -297,8 +297,8 @@ Namespace Renvotro.Gestellsystem
 
         Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
             Select Case p_reader.LocalName
-                Case Strings.U8IPZoo1I(1000)
-                    Dim typeName As String = p_reader.GetAttribute(Strings.U8IPZoo1I(2228))
+                Case r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1000)
+                    Dim typeName As String = p_reader.GetAttribute(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228))
                     Dim typ As Type = Type.GetType(typeName)
                     ' A resolved type that does not derive from Schienentyp is rejected here,
                     ' before any instance of it is created.
@@ -311,7 +311,7 @@ Namespace Renvotro.Gestellsystem
                     Me.Schienentyp = DirectCast(typ.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Renvotro.Typ.Schienentyp)
                     Me.Schienentyp.ReadXml(p_reader)
 
-                Case Strings.U8IPZoo1I(7430) ' Dachkonstruktion
+                Case r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(7430) ' Dachkonstruktion
                     ' ReadXml is called on the property value, so a fresh instance has to be in
                     ' place first; it also replaces any value read or set earlier.
                     Me.Dachkonstruktion = New Galnelio.Typ.Dachkonstruktion ' Statt Null
@@ -333,17 +333,17 @@ Namespace Renvotro.Gestellsystem
             If Me.Schienentyp IsNot Nothing Then
                 ' This element name and attribute name must stay the same as the keys checked in
                 ' ReadXmlSelect, or the rail type is not read back.
-                writer.WriteStartElement(Strings.U8IPZoo1I(1000))
+                writer.WriteStartElement(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1000))
                 ' The assembly-qualified name is what Type.GetType in ReadXmlSelect turns back
                 ' into a type, so the rail type class has to keep that name for saved files to
                 ' load.
-                writer.WriteAttributeString(Strings.U8IPZoo1I(2228), Me.Schienentyp.GetType.AssemblyQualifiedName)
+                writer.WriteAttributeString(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228), Me.Schienentyp.GetType.AssemblyQualifiedName)
                 Me.Schienentyp.WriteXml(writer)
                 writer.WriteEndElement()
             End If
 
             If Me.Dachkonstruktion IsNot Nothing Then
-                writer.WriteStartElement(Strings.U8IPZoo1I(7430)) ' Dachkonstruktion
+                writer.WriteStartElement(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(7430)) ' Dachkonstruktion
                 Me.Dachkonstruktion.WriteXml(writer)
                 writer.WriteEndElement()
             End If

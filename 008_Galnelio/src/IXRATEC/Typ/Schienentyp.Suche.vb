@@ -1,0 +1,15 @@
+Namespace IXRATEC.Typ
+Partial Public Class Schienentyp
+
+    ''' <summary>
+    ''' Der Schienentyp dieser Bezeichnung aus der Datenbank des Herstellers (Nothing, wenn es keinen gibt).
+    ''' </summary>
+    Public Shared Function getSchienentyp(ByVal p_Bezeichnung As String) As Schienentyp
+        Return Global.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp(p_Bezeichnung)
+    End Function
+
+    Public Shared Function getSchienentypVonBezeichnung(ByVal p_Bezeichnung As String) As Schienentyp
+        Return Global.ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp(p_Bezeichnung)
+    End Function
+End Class
+End Namespace
