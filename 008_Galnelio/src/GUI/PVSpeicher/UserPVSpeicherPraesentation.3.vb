@@ -144,7 +144,7 @@ Partial Public Class UserPVSpeicherPraesentation
         Dim dN As Boolean = False
         ' An Abregelungsfaktor below 1 sets the flag that is passed to the time-step yield
         ' calculation.
-        If ModPVscout.getAbregelungsfaktor() < 1 Then
+        If ModPVscout.getAbriegelungsfaktor() < 1 Then
             dN = True
         End If
 
