@@ -29,7 +29,7 @@ Partial Public Class UserDachZeichnung
                 PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
 
                 v_statusmonitorIxraTec = New Objekt(Message.WARNUNG_IXRATEC_KEINESTATIK_BERECHNUNG_MOEGLICH,
-                                                   Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+                                                   Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' Only these two coverings show the warning. Any other covering removes it, so a
                 ' changed covering clears an earlier warning.
                 If p_dz.Dacheindeckung = Dacheindeckung.BLECHFALZ Or
@@ -94,16 +94,16 @@ Partial Public Class UserDachZeichnung
             ' positive. When both are zero, no total message is shown.
             If TryCast(p_dz.Gestell, PVscout.BaseGestellsystem.Obrotor).MaxAuflast > 0 AndAlso v_summeAuflast > 0 Then
                 getFromMainFrame.zeigeWarning(New Objekt(String.Format(getText(""), v_summeAuflast, v_summeFreiflaeche),
-                                                         Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+                                                         Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
             ElseIf v_summeFreiflaeche > 0 Then
                 getFromMainFrame.zeigeWarning(New Objekt(getText("") & "" & CStr(v_summeFreiflaeche) & "",
-                                                         Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+                                                         Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
             End If
 
             ' An exception in any check below is caught and ignored. Warnings after the failing
             ' check then keep whatever state they had before.
             Try
-                Dim v_warnmessageNeigung As New Objekt(Message.WARNUNG_OBROTOR_DACHNEIGUNG, Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+                Dim v_warnmessageNeigung As New Objekt(Message.WARNUNG_OBROTOR_DACHNEIGUNG, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' On a flat roof a pitch from -5 to 5 inclusive is accepted. For example, 5 raises
                 ' no warning and 5.1 does.
                 If p_dz.Dachart = Dachart.FLACHDACH AndAlso
@@ -125,7 +125,7 @@ Partial Public Class UserDachZeichnung
                     getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.modulabmessungen_msg)
                 End If
 
-                v_summeAuflastObrotor = New Objekt(Message.WARNUNG_OBROTOR_MAXIMALBELLASTUNGMODULUEBERSCHRITTEN, Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+                v_summeAuflastObrotor = New Objekt(Message.WARNUNG_OBROTOR_MAXIMALBELLASTUNGMODULUEBERSCHRITTEN, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 snowWarning = False
                 If snowWarning Then
                     getFromMainFrame.zeigeWarning(v_summeAuflastObrotor)
@@ -138,7 +138,7 @@ Partial Public Class UserDachZeichnung
         ElseIf TypeOf (PVscout.getGestellsystem(p_dz)) Is BasisGestellObrotor AndAlso
             p_dz.Dachart <> Dachart.FLACHDACH Then
 
-            v_warnmessageNachweisNeigung = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_NEIGUNG, Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+            v_warnmessageNachweisNeigung = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_NEIGUNG, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' Here a pitch of exactly 5 already counts as enough, so the proof note is shown only
             ' below 5.
             If getMaxNeigung(p_dz) >= 5 Then
@@ -148,14 +148,14 @@ Partial Public Class UserDachZeichnung
             End If
 
             'Nachweis Schiene
-            v_warnmessageNachweisSchiene = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_SCHIENE, Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+            v_warnmessageNachweisSchiene = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_SCHIENE, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If ModPVscout.g_projekt.SchieneNachgewiesen(p_dz) Then
                 getFromMainFrame.entferneWarning(v_warnmessageNachweisSchiene)
             Else
                 getFromMainFrame.zeigeWarning(v_warnmessageNachweisSchiene)
             End If
 
-            v_warnmessageNachweisBefestiger = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_BEFESTIGER, Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+            v_warnmessageNachweisBefestiger = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_BEFESTIGER, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If BefestigerNachgewiesen(p_dz) Then
                 getFromMainFrame.entferneWarning(v_warnmessageNachweisBefestiger)
             Else
@@ -165,7 +165,7 @@ Partial Public Class UserDachZeichnung
             ' This uses the same message as the flat-roof pitch check, so whichever branch runs
             ' shows or clears it. On pitched roofs it applies only to the two Mach1 elevated
             ' types.
-            v_warnmessageDachneigung = New Objekt(Message.WARNUNG_OBROTOR_DACHNEIGUNG, Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+            v_warnmessageDachneigung = New Objekt(Message.WARNUNG_OBROTOR_DACHNEIGUNG, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If (TypeOf (PVscout.getGestellsystem(p_dz)) Is Mach1SuedAufstaenderung OrElse
                 TypeOf (PVscout.getGestellsystem(p_dz)) Is Mach1FastWestAufstaenderungOstWest) AndAlso
                 (getMaxNeigung(p_dz) > 5 OrElse getMaxNeigung(p_dz) < -5) Then
