@@ -73,29 +73,29 @@ Partial Public Class UserGeneratorDaten
         ' Each thickness is stored in thousandths and truncated, for example 0.75 becomes 750 and
         ' 0.0015 becomes 1. A failed read leaves 0.
         Try
-            blechdickeS = Math.Truncate((KantenDDW_Blechdicke_Stirn1000.nf * 1000))
+            blechdickeS = System.Math.Truncate((KantenDDW_Blechdicke_Stirn1000.nf * 1000))
         Catch ex As Exception
         End Try
 
         Try
-            blechdickeR = Math.Truncate((KantenDDW_Blechdicke_Rinne1000.nf * 1000))
+            blechdickeR = System.Math.Truncate((KantenDDW_Blechdicke_Rinne1000.nf * 1000))
         Catch ex As Exception
         End Try
 
         ' Blech, Giebel and Traufe are read only when getVal accepts the dropdown; otherwise they
         ' stay 0.
         Try
-            If getVal(blechDropdown) Then blechdickeW = Math.Truncate(blechDropdown.nf * 1000)
+            If getVal(blechDropdown) Then blechdickeW = System.Math.Truncate(blechDropdown.nf * 1000)
         Catch ex As Exception
         End Try
 
         Try
-            If getVal(Me.kantenDropdownGiebelActive) Then blechdickeG = Math.Truncate(kantenDropdownGiebelActive.nf * 1000)
+            If getVal(Me.kantenDropdownGiebelActive) Then blechdickeG = System.Math.Truncate(kantenDropdownGiebelActive.nf * 1000)
         Catch ex As Exception
         End Try
 
         Try
-            If getVal(Me.kantenDropdownTraufeActive) Then blechdickeT = Math.Truncate(kantenDropdownTraufeActive.nf * 1000)
+            If getVal(Me.kantenDropdownTraufeActive) Then blechdickeT = System.Math.Truncate(kantenDropdownTraufeActive.nf * 1000)
         Catch ex As Exception
         End Try
 

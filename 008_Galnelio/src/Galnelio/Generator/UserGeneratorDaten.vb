@@ -20,10 +20,6 @@ Partial Public Class UserGeneratorDaten
     Implements Navigation.IControlUserMainFrame
     Implements IReloadable
 
-    ''' <summary>
-    ''' Raised by DachAktualisieren with this control as both sender and argument.
-    ''' </summary>
-    Public Event generatorDatenSchreiben As generatorDatenSchreibenEventHandler
     'Alle dachabhängigen Einstellungen werden nun neu dargestellt
     Public Sub DachAktualisieren()
 
