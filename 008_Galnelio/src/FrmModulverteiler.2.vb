@@ -12,26 +12,6 @@ Imports Velterex
 Partial Public Class FrmModulverteiler
     Inherits FrmDatabase
 
-    ''' <summary>
-    ''' Plausibility range for Uoc divided by Umpp. For example, with Umpp = 30 V, Uoc must lie
-    ''' between 30.6 V and 55.2 V.
-    ''' </summary>
-    Private Const ObereGrenzeVerhaeltnissUocZuUmpp As Decimal = 1.84D
-    Private Const UntereGrenzeVerhaeltnissUocZuUmpp As Decimal = 1.02D
-    ''' <summary>
-    ''' Isc divided by Impp must lie between these limits. With Impp = 8 A, Isc must lie between
-    ''' about 8.011 A and 12.88 A.
-    ''' </summary>
-    Private Const ObereGrenzeVerhaeltnissIscZuImpp As Decimal = 1.61D
-    Private Const UntereGrenzeVerhaeltnissIscZuImpp As Decimal = 1.0014D
-    ''' <summary>
-    ''' Both voltage coefficient limits are negative. The upper limit is the one closer to zero
-    ''' (-0.0017 &gt; -0.47).
-    ''' </summary>
-    Private Const ObereGrenzeTKSpannungInVproK As Decimal = -0.0017D
-    Private Const UntereGrenzeTKSpannungInVproK As Decimal = -0.47D
-    Private Const ObereGrenzeTKStromInAproK As Decimal = 0.02246D
-    Private Const UntereGrenzeTKStromInAproK As Decimal = 0.000107D
 
     Public Event schreibeModulverteilerInBenutzerDatenbank As schreibeModulverteilerInBenutzerDatenbankEventHandler
     Public Event schreibeModulverteilerListeInBenutzerDatenbank As schreibeModulverteilerListeInBenutzerDatenbankEventHandler
