@@ -26,18 +26,6 @@ Partial Public Class FrmModulverteiler
     Friend WithEvents buCloseCopy As Galnelio.Controls.ButtonLanguage
 
     ''' <summary>
-    ''' Art is a plain Integer, so any value other than -1, 0 or 1 falls into the last case of the
-    ''' event's remarks. Raising the event with no subscriber does nothing.
-    ''' </summary>
-    Public Delegate Sub schreibeModulverteilerInBenutzerDatenbankEventHandler(ByVal modulverteiler As Galnelio.Artikel.Modulverteiler, ByVal Art As Integer)
-
-    ''' <summary>
-    ''' Only the whole list is passed, with no Art value, so the receiver cannot tell edited, new,
-    ''' copied and deleted entries apart.
-    ''' </summary>
-    Public Delegate Sub schreibeModulverteilerListeInBenutzerDatenbankEventHandler(ByVal modulverteilerL As List(Of Galnelio.Artikel.Modulverteiler))
-
-    ''' <summary>
     ''' Bounds for the ratio of open-circuit to MPP voltage. Both are above 1 because Uoc exceeds
     ''' Umpp. Example: Umpp 30 V and Uoc 37 V give 37 / 30 = 1.233, which lies between 1.02 and
     ''' 1.84.
