@@ -60,7 +60,7 @@ Partial Public Class UserGeneratorDaten
     ''' Builds a roof drawing from the current entries only to check its size. The result is not
     ''' kept.
     ''' </summary>
-    Public Function allowToNavigate() As Boolean Implements Galnelio.Controls.IStatus.allowToNavigate
+    Public Function allowToNavigate() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.allowToNavigate
 
         Dim dachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
 
@@ -156,7 +156,7 @@ Partial Public Class UserGeneratorDaten
         Return True
     End Function
 
-    Public Function getDescription() As Message Implements Galnelio.Controls.IStatus.getDescription
+    Public Function getDescription() As Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
         Return Message.DESCGENERATORDATEN
     End Function
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe

@@ -10,7 +10,7 @@ Partial Public Class UserGeneratorDaten
 	Implements Galnelio.Navigation.IControlUserMainFrame
 	Implements Galnelio.Controls.IReloadable
 
-    Public Sub SaveMe() Implements Galnelio.Navigation.IControlUserMainFrame.SaveMe
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
         ' This control is sent as both sender and data; with no subscriber nothing is saved.
         RaiseEvent generatorDatenSchreiben(Me, Me)
     End Sub

@@ -291,7 +291,7 @@ Partial Public Class UserGeneratorDaten
     ''' Reports only the basic lightning protection option. The type 2 and surge variants are
     ''' reported by the two functions below.
     ''' </summary>
-    Public Function getBlitzschutz() As Boolean Implements IReloadable.getBlitzschutz
+    Public Function getBlitzschutz() As Boolean
         Return Me.upBlitzschutz.rbpWithBlitzschutz.Checked
     End Function
 

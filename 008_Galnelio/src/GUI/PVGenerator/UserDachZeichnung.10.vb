@@ -6,7 +6,7 @@ Partial Public Class UserDachZeichnung
     Implements Galnelio.Navigation.IControlUserMainFrame
     Implements Galnelio.Controls.IReloadable
 
-    Public Event eventWaitingStatusChanged As eventWaitingStatusChangedEventHandler Implements Galnelio.Navigation.IControlUserMainFrame.eventWaitingStatusChanged
+    Public Event eventWaitingStatusChanged As eventWaitingStatusChangedEventHandler
 
     ''' <summary>
     ''' Sets inWork for the whole run and clears it at the end. The Waiting status is turned off

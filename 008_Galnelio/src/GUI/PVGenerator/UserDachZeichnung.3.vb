@@ -8,7 +8,7 @@ Namespace GUI.PVGenerator
 
 #Region " ROOF DATA "
 
-        Public Sub SaveMe() Implements Galnelio.Navigation.IControlUserMainFrame.SaveMe
+        Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
             ' The mode is switched to MODUL before the data is read out for saving, so the saved
             ' state always has this mode.
             getCurrentUserRoofComplete.RoofElements.Mode = enumDachModus.MODUL
@@ -22,7 +22,7 @@ Namespace GUI.PVGenerator
             RaiseEvent eventDachdatenSpeichern(Me, New EventArgs, getCurrentUserRoofComplete.getDatenDachzeichnung(getCurrentUserRoofComplete.Dachdaten, False, True))
         End Sub
 
-        Public Sub ResetMe() Implements Galnelio.Navigation.IControlUserMainFrame.ResetMe
+        Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
 
             ' Any failure while resetting is swallowed, so ResetMe never throws.
             Try

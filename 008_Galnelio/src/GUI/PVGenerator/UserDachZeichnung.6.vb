@@ -38,7 +38,7 @@ Partial Public Class UserDachZeichnung
 #Region "PUBLICS"
 
 
-    Public Sub schreibeWerteAufGui(sender As Object, p As Projekt) Implements Galnelio.Navigation.IControlUserMainFrame.schreibeWerteAufGui
+    Public Sub schreibeWerteAufGui(sender As Object, p As Projekt)
 
 
         reloadListeDachobjekte()

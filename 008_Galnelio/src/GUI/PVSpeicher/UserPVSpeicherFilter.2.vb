@@ -39,7 +39,7 @@ Partial Public Class UserPVSpeicherFilter
     End Sub
 
 
-    Public Overridable Sub setAktiv()
+    Public Overridable Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
 
         Dim speicherEinblenden As Boolean
 

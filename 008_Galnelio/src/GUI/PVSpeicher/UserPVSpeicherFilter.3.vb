@@ -12,7 +12,7 @@ Partial Public Class UserPVSpeicherFilter
     Implements Galnelio.Navigation.IControlUserMainFrame
     Implements Galnelio.Controls.IReloadable
 
-    Public Sub SaveMe() Implements Galnelio.Navigation.IControlUserMainFrame.SaveMe
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
         ' Writes the active components, the chosen article numbers and the filter into g_projekt.
         selectProjektSpeicherAnlageAktivierteKomponenten(g_projekt, getSelectedAnlageUserControl)
         g_projekt.GewaehltePVSpeicherArtikelnummern = getGewaehlteWechselrichterArtikelnummern()

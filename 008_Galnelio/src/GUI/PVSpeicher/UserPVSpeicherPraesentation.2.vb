@@ -61,7 +61,7 @@ Namespace GUI.PVSpeicher
         Public Function allowToNavigate() As Boolean Implements IControlUserMainFrame.allowToNavigate
             Return True
         End Function
-        Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message
+        Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
             Return Galnelio.Controls.StatusMonitor.Message.DESCPVSPEICHERPREASENTATION
         End Function
         Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
