@@ -1,0 +1,85 @@
+Namespace GUI.Warenkorb
+Partial Public Class UserPreiskalkulation_PVscout
+    Inherits Galnelio.UserControl
+
+    ''' <summary>
+    ''' Der Rabatt, den das Hauptfenster mit den Werten der Kalkulation übergibt; SaveMe gibt ihn
+    ''' unverändert zurück, die Ansicht hat kein Feld dafür.
+    ''' </summary>
+    Private m_rabatt As Decimal
+
+    ''' <summary>
+    ''' Beim Anzeigen werden die Preise der Stückliste aktualisiert und die Zusatzzeilen neu geladen.
+    ''' </summary>
+    Public Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
+        Me.Enabled = True
+        Me.ReloadMe()
+    End Sub
+
+    ''' <summary>
+    ''' Wie bei der WelroNo-Preiskalkulation: zurücksetzen und sperren.
+    ''' </summary>
+    Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
+        Me.ResetMe()
+        Me.Enabled = False
+    End Sub
+
+    Public Function allowToNavigate() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.allowToNavigate
+        Return True
+    End Function
+
+    Public Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
+        Return Galnelio.Controls.StatusMonitor.Message.DESCPREISKALKULATION
+    End Function
+
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Aktualisiert die Preise der Stückliste aus dem Artikelstamm und zeigt die Zusatzzeilen
+    ''' (Bezeichnung, Preis je Zeile 1 bis 5) und die Summe, die das Hauptfenster hält.
+    ''' </summary>
+    Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
+        Dim zeilenExtras As New Dictionary(Of Integer, List(Of String))
+        Dim summe As Decimal = 0D
+
+        Me.aktualisierePreiseDerStuecklisteGsys()
+        RaiseEvent getPreiskalkulationWerte(Me, zeilenExtras, summe, m_rabatt)
+
+        For zeile As Integer = 1 To 5
+            Dim werte As List(Of String) = Nothing
+            If zeilenExtras IsNot Nothing AndAlso zeilenExtras.ContainsKey(zeile) Then werte = zeilenExtras(zeile)
+            getProduktfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 0, werte(0), "")
+            getPreisfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 1, werte(1), "")
+        Next
+        Me.lblSummeWert_EUR.Text = CStr(summe)
+    End Sub
+
+    Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
+    End Sub
+
+    ''' <summary>
+    ''' Gibt die Zusatzzeilen (Bezeichnung, Preis) und die Summe an das Hauptfenster.
+    ''' </summary>
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
+        Dim zeilenExtras As New Dictionary(Of Integer, List(Of String))
+        Dim summe As Decimal = 0D
+
+        For zeile As Integer = 1 To 5
+            zeilenExtras.Add(zeile, New List(Of String) From {getProduktfeld(zeile).Text, getPreisfeld(zeile).Text})
+        Next
+        Decimal.TryParse(Me.lblSummeWert_EUR.Text, summe)
+        RaiseEvent setPreiskalkulationWerte(Me, zeilenExtras, summe, m_rabatt)
+    End Sub
+
+    Private Function getProduktfeld(ByVal p_Zeile As Integer) As Galnelio.Controls.TextBoxMaskedLanguage
+        Return New Galnelio.Controls.TextBoxMaskedLanguage() {txtPos1Produkt, txtPos2Produkt, txtPos3Produkt, txtPos4Produkt, txtPos5Produkt}(p_Zeile - 1)
+    End Function
+
+    Private Function getPreisfeld(ByVal p_Zeile As Integer) As Galnelio.Controls.TextBoxMaskedLanguage
+        Return New Galnelio.Controls.TextBoxMaskedLanguage() {txtPos1Preis, txtPos2Preis, txtPos3Preis, txtPos4Preis, txtPos5Preis}(p_Zeile - 1)
+    End Function
+
+End Class
+End Namespace
