@@ -25,4 +25,11 @@ Partial Public Class UserGeneratorDaten
         Return getSprachText(p_TextKey)
     End Function
 
+    ''' <summary>
+    ''' Schaltet die Ansicht als Navigationsschritt ein oder aus (sichtbar, wie UserStueckliste).
+    ''' </summary>
+    Private Sub setStatus(ByVal p_Aktiv As Boolean)
+        Me.Visible = p_Aktiv
+    End Sub
+
 End Class
