@@ -1,4 +1,6 @@
-﻿Partial Public Class FrmAuswahlModul
+﻿Imports Galnelio.Artikel
+
+Partial Public Class FrmAuswahlModul
     Inherits FrmBase
 
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
@@ -73,6 +75,40 @@
     ''' </summary>
     Private Function getMainWindow() As Form
         Return Me.Owner
+    End Function
+
+    ''' <summary>
+    ''' Die Herstellerauswahl unter dem Namen, mit dem die Programmeinstellungen sie füllen.
+    ''' </summary>
+    Friend ReadOnly Property cobModulHersteller As Galnelio.Controls.ComboBox
+        Get
+            Return Me.ValueString_Hersteller
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Modulauswahl dieses Dialogs (die Programmeinstellungen geben ihr über setData die Module).
+    ''' </summary>
+    Friend ReadOnly Property userAuswahlModul As FrmAuswahlModul
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Übernimmt die Module und zeigt die des Herstellers p_Hersteller zur Wahl.
+    ''' </summary>
+    Public Sub setData(ByVal p_Hersteller As Object, ByVal p_PVModule As List(Of PVModul))
+        Me.schreibeWerteHerstellerAufGui(p_PVModule)
+        Me.comboModultyp.Items.Clear()
+        If Me.PVModulList IsNot Nothing Then fuelleComboModultyp(Me.comboModultyp, CStr(p_Hersteller), Me.PVModulList.ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Das gewählte PV-Modul (Nothing, wenn keines gewählt ist).
+    ''' </summary>
+    Public Function GetData() As PVModul
+        Return TryCast(Me.comboModul.SelectedItem, PVModul)
     End Function
 
     Private m_alsEigenschaftenAnzeigen As Boolean
