@@ -84,6 +84,25 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Kombinationen zur Auswahl (KombinationListe) und die mit Speicher (KombinationListeMitAkku).</summary>
+    Public Property Kombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombinationListe = value
+        End Set
+    End Property
+
+    Public Property AkkuKombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListeMitAkku
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombinationListeMitAkku = value
+        End Set
+    End Property
+
     Public Property AuslegungsverhaeltnisManuell() As Boolean
         Get
             Return ManuellesAuslegungsveraheltnis
@@ -147,6 +166,25 @@ Partial Public Class Projekt
         Get
             Return Standort
         End Get
+    End Property
+
+    ''' <summary>Die vom Anwender gewählten Zonen der Standortmaske: die Zonen des Projekts.</summary>
+    Public Property BenutzerWindlastzone() As Galnelio.Standort.Typ.Windlastzone
+        Get
+            Return Windlastzone
+        End Get
+        Set(value As Galnelio.Standort.Typ.Windlastzone)
+            Windlastzone = value
+        End Set
+    End Property
+
+    Public Property BenutzerSchneelastzone() As Galnelio.Standort.Typ.Schneelastzone
+        Get
+            Return Schneelastzone
+        End Get
+        Set(value As Galnelio.Standort.Typ.Schneelastzone)
+            Schneelastzone = value
+        End Set
     End Property
 
     Public Property Tiefland() As Boolean
@@ -219,6 +257,18 @@ Partial Public Class Projekt
         Return Daecherliste
     End Function
 
+    Public ReadOnly Property DachListe() As DaecherListe
+        Get
+            Return Daecherliste
+        End Get
+    End Property
+
+    Public ReadOnly Property Stückliste() As Galnelio.Stueckliste.BillOfMaterialsListe
+        Get
+            Return StueckListe
+        End Get
+    End Property
+
     Public ReadOnly Property Stuecklisten() As Galnelio.Stueckliste.BillOfMaterialsListe
         Get
             Return StueckListe
@@ -230,7 +280,7 @@ Partial Public Class Projekt
     End Function
 
     ''' <summary>Die Stückliste des Projekts über Dach und Feld (-1: alle), wie getGesamteStueckliste.</summary>
-    Public Function GetBillOfMaterials(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As Galnelio.Stueckliste.BillOfMaterials
+    Public Function GetBillOfMaterials(Optional ByVal p_DachID As Integer = -1, Optional ByVal p_FeldID As Integer = -1, Optional ByVal p_NeuBerechnen As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
         Return getGesamteStueckliste(p_DachID, p_FeldID, p_NeuBerechnen)
     End Function
 
@@ -271,6 +321,30 @@ Partial Public Class Projekt
             Return SchneelastAmBoden_Manuell
         End Get
     End Property
+
+#End Region
+
+#Region "Preiskalkulation"
+
+    ''' <summary>Der Zuschlag der Preiskalkulation in Prozent (Preiskalkulation_Aufschlag).</summary>
+    Public ReadOnly Property Preiskalkulation_Zuschlag() As Object
+        Get
+            Return Preiskalkulation_Aufschlag
+        End Get
+    End Property
+
+#End Region
+
+#Region "Wirtschaftlichkeit"
+
+    ''' <summary>Die Wirtschaftlichkeitsdaten des Projekts (Wirtschaftlichkeit).</summary>
+    Public Function getWirtschaftlichkeit() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Return Wirtschaftlichkeit
+    End Function
+
+    Public Sub setWirtschaftlichkeit(ByVal p_Wirtschaftlichkeit As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
+        Wirtschaftlichkeit = p_Wirtschaftlichkeit
+    End Sub
 
 #End Region
 
