@@ -12,6 +12,51 @@ Namespace Calnovia.Artikel
     Public Class Klemme
         Inherits Galnelio.Artikel.Artikel
 
+        #Region "Die Werte unter den Namen der Datenbank und der Gestellsysteme"
+        ''' <summary>Die Rahmenart der Module, für die die Klemme passt.</summary>
+        Public Property Modulrahmen() As Galnelio.Typ.PVModulrahmen
+            Get
+                Return Me.RahmenArt
+            End Get
+            Set(ByVal value As Galnelio.Typ.PVModulrahmen)
+                Me.RahmenArt = value
+            End Set
+        End Property
+
+        ''' <summary>Die kleinste Modulhöhe (Rahmendicke) in mm, die die Klemme fasst.</summary>
+        Public Property Modulhöhe_min_mm() As Decimal
+            Get
+                Return Me.MinModulDicke_mm
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MinModulDicke_mm = value
+            End Set
+        End Property
+
+        ''' <summary>Die größte Modulhöhe (Rahmendicke) in mm, die die Klemme fasst.</summary>
+        Public Property Modulhöhe_max_mm() As Decimal
+            Get
+                Return Me.MaxModulDicke_mm
+            End Get
+            Set(ByVal value As Decimal)
+                Me.MaxModulDicke_mm = value
+            End Set
+        End Property
+
+        Public ReadOnly Property MinModulhoehe() As Decimal
+            Get
+                Return Me.MinModulDicke_mm
+            End Get
+        End Property
+
+        Public ReadOnly Property MaxModulhoehe() As Decimal
+            Get
+                Return Me.MaxModulDicke_mm
+            End Get
+        End Property
+        #End Region
+
+
         Private m_MinModulDicke_mm As Decimal
         Private m_MaxModulDicke_mm As Decimal
         Private m_MitErdung As Boolean
