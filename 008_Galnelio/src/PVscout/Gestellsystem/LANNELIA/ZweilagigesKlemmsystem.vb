@@ -40,9 +40,9 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
 	    Public Sub New(ByVal p_Vorlage As ZweilagigesKlemmsystem)
 	        MyBase.New(p_Vorlage)
-	        Me.ModulTraegerschienentyp = p_Vorlage.Me.ModulTraegerschienentyp
-	        Me.GrundTraegerschienentyp = p_Vorlage.Me.GrundTraegerschienentyp
-	        Me.Klemmsystem = p_Vorlage.Me.Klemmsystem
+	        Me.ModulTraegerschienentyp = p_Vorlage.ModulTraegerschienentyp
+	        Me.GrundTraegerschienentyp = p_Vorlage.GrundTraegerschienentyp
+	        Me.Klemmsystem = p_Vorlage.Klemmsystem
 	    End Sub
 
 

@@ -27,10 +27,10 @@ Namespace PVscout.Gestellsystem.MiveTro
 
         Public Sub New(ByVal p_Vorlage As ZweilagigesKlemmsystem)
             MyBase.New(p_Vorlage)
-            Me.ModulTraegerschienentyp = p_Vorlage.Me.ModulTraegerschienentyp
-            Me.GrundTraegerschienentyp = p_Vorlage.Me.GrundTraegerschienentyp
-            Me.Klemmsystem = p_Vorlage.Me.Klemmsystem
-            Me.TrapezAktiv = p_Vorlage.Me.TrapezAktiv
+            Me.ModulTraegerschienentyp = p_Vorlage.ModulTraegerschienentyp
+            Me.GrundTraegerschienentyp = p_Vorlage.GrundTraegerschienentyp
+            Me.Klemmsystem = p_Vorlage.Klemmsystem
+            Me.TrapezAktiv = p_Vorlage.TrapezAktiv
         End Sub
 
 
