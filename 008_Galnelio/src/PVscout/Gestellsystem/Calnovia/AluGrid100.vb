@@ -13,6 +13,32 @@ Namespace PVscout.Gestellsystem.Calnovia
   Partial Public Class AluGrid100
     Inherits BasisGestellsystem
     Implements IEindimensionalesGestellsystem
+
+      ''' <summary>
+      ''' Leeres System, wie es das Einlesen aus XML anlegt.
+      ''' </summary>
+      Public Sub New()
+          MyBase.New()
+      End Sub
+
+      ''' <summary>
+      ''' AluGrid100 auf dem Flachdach (ohne Dachneigung und Haken): Modul, Aufständerungswinkel, Lasten
+      ''' und ob es ein AluGrid100+ ist.
+      ''' </summary>
+      Public Sub New(ByVal p_PvModul As Galnelio.Artikel.PVModul, ByVal p_Aufstaenderungswinkel As Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_isAluGridPlus As Boolean)
+          MyBase.New(Nothing, p_PvModul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, 0D, False)
+          m_isAluGridPlus = p_isAluGridPlus
+          m_Berechnungen = New Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen(p_PvModul, p_Aufstaenderungswinkel)
+      End Sub
+
+      Public Sub New(ByVal p_Vorlage As AluGrid100)
+          MyBase.New(p_Vorlage)
+          m_isAluGridPlus = p_Vorlage.m_isAluGridPlus
+          m_Berechnungen = p_Vorlage.m_Berechnungen
+          m_BerechnenGrundtraegerVerbinder = p_Vorlage.m_BerechnenGrundtraegerVerbinder
+          m_AnzahlGrundtraegerVerbinder = p_Vorlage.m_AnzahlGrundtraegerVerbinder
+      End Sub
+
       Private m_AnzahlGrundtraegerVerbinder As Integer
       Private m_BerechnenGrundtraegerVerbinder As Boolean
       Private m_Berechnungen As Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen

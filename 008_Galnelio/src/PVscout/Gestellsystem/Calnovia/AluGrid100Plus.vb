@@ -5,6 +5,15 @@ Namespace PVscout.Gestellsystem.Calnovia
 Partial Public Class AluGrid100Plus
     Inherits AluGrid100
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As AluGrid100Plus)
+        MyBase.New(p_Vorlage)
+    End Sub
+
+
     ''' <summary>
     ''' Konstruktor für die Klasse AluGrid100Plus
     ''' </summary>

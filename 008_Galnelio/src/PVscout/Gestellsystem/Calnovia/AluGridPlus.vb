@@ -5,6 +5,18 @@ Namespace PVscout.Gestellsystem.Calnovia
 Partial Public Class AluGridPlus
     Inherits AluGrid
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' AluGrid+ aus einem AluGrid (mit dessen Modul, Berechnungen und Lasten).
+    ''' </summary>
+    Public Sub New(ByVal p_AluGrid As AluGrid)
+        MyBase.New(p_AluGrid)
+    End Sub
+
+
 
     Public Overrides Function Copy() As Object
         ' The cast picks the constructor overload that takes an AluGrid; the copy is still an

@@ -12,6 +12,33 @@ Partial Public Class AluGrid
     Inherits BasisGestellsystem
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
 
+    ''' <summary>
+    ''' Leeres System, wie es das Einlesen aus XML anlegt.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' AluGrid auf dem Flachdach (ohne Dachneigung und Haken): das Modul, der Aufständerungswinkel der
+    ''' Berechnungen, der Sonneneinfallswinkel und die Lasten. Der Winkel in Grad folgt aus den
+    ''' Berechnungen (RealerAufstaenderungswinkel_Grad).
+    ''' </summary>
+    Public Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Aufstaenderungswinkel As Global.Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel, ByVal p_Aufstaenderungswinkel_Grad As Decimal, ByVal p_SonnenEinfallswinkel_Grad As Double, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_isAluGridPlus As Boolean)
+        MyBase.New(Nothing, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, 0D, False)
+        m_isAluGridPlus = p_isAluGridPlus
+        m_Berechnungen = New Global.Calnovia.Montagesysteme.AluGrid.Berechnungen(p_Modul, p_Aufstaenderungswinkel, 0, p_SonnenEinfallswinkel_Grad)
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As AluGrid)
+        MyBase.New(p_Vorlage)
+        m_isAluGridPlus = p_Vorlage.m_isAluGridPlus
+        m_Berechnungen = p_Vorlage.m_Berechnungen
+        m_BerechnenGrundtraegerVerbinder = p_Vorlage.m_BerechnenGrundtraegerVerbinder
+        m_AnzahlGrundtraegerVerbinder = p_Vorlage.m_AnzahlGrundtraegerVerbinder
+    End Sub
+
+
     Private m_Berechnungen As Global.Calnovia.Montagesysteme.AluGrid.Berechnungen
     Private m_isAluGridPlus As Boolean
     Private m_BerechnenGrundtraegerVerbinder As Boolean
