@@ -27,6 +27,13 @@ Namespace PVscout.Gestellsystem.SelraRio
         Implements IEquatable(Of Object)
 
         ''' <summary>
+        ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+
+        ''' <summary>
         ''' These element and attribute names are the stored XML format. Renaming one means values
         ''' in files written earlier are no longer read.
         ''' </summary>

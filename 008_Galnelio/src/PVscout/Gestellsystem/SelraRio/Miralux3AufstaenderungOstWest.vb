@@ -8,6 +8,22 @@ Partial Public Class Miralux3AufstaenderungOstWest
     Inherits BasisGestellSelraRio
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_SonnenEinfallswinkel_Grad As Integer)
+        MyBase.New(p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad)
+        m_SonnenEinfallswinkel_Grad = p_SonnenEinfallswinkel_Grad
+    End Sub
+
+    Public Sub New(ByVal p_Vorlage As Miralux3AufstaenderungOstWest)
+        MyBase.New(p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad)
+        m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+        m_Stuetze = p_Vorlage.m_Stuetze
+    End Sub
+
+
 
 
 #Region "Properties"
