@@ -10,6 +10,13 @@ Namespace PVscout.Gestellsystem.Minovio
     Public MustInherit Class BasisGestellMinovio
         Implements Galnelio.Interface.Gestellsystem.IGestellsystem, System.IEquatable(Of Object)
 
+        ''' <summary>
+        ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+
 
 #Region " Implementation von Galnelio.Interface.Gestellsystem.IGestellsystem "
 

@@ -8,6 +8,21 @@ Namespace PVscout.Gestellsystem.Minovio
     Partial Public Class MinovioFassade
         Inherits BasisGestellMinovio
         Implements IEindimensionalesGestellsystem
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_AufstaenderungsWinkel As Integer)
+            MyBase.New(p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad)
+            m_AufstaenderungsWinkel = p_AufstaenderungsWinkel
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As MinovioFassade)
+            MyBase.New(p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad)
+            m_AufstaenderungsWinkel = p_Vorlage.m_AufstaenderungsWinkel
+        End Sub
+
         Private m_AufstaenderungsWinkel As Decimal
 
 #Region "Eigenschaften (implementiert)"
