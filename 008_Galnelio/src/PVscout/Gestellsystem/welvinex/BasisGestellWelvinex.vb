@@ -23,6 +23,13 @@ Namespace PVscout.Gestellsystem.welvinex
     Public MustInherit Class BasisGestellWelvinex
         Implements IGestellsystem, IEquatable(Of Object)
 
+        ''' <summary>
+        ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+
 #Region "Konstanten"
         Protected Const c_XML_ELEMENT_BEFESTIGUNGSMITTEL = "Befestigungsmittel"
         Protected Const c_XML_ELEMENT_MODUL = "Modul"

@@ -16,6 +16,21 @@ Namespace PVscout.Gestellsystem.welvinex
         Inherits BasisGestellWelvinex
         Implements IZweidimensionalesGestell
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal p_Befestigungsmittel As Global.welvinex.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_BefestigungsArt As Global.welvinex.Typ.Befestigungsart, ByVal p_SchienenTyp As Global.welvinex.Typ.Schienentyp, ByVal p_TrapezAktiv As Boolean)
+            MyBase.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_BefestigungsArt, p_SchienenTyp)
+            m_TrapezAktiv = p_TrapezAktiv
+        End Sub
+
+        Public Sub New(ByVal p_Vorlage As SewafixEinlegeSystemHorizontal)
+            MyBase.New(p_Vorlage.Befestigungsmittel, p_Vorlage.Modul, p_Vorlage.Winddruck_kN_pro_m2, p_Vorlage.SchneelastAmBoden_kN_pro_m2, p_Vorlage.Dachneigung_Grad, p_Vorlage.BefestigungsArt, p_Vorlage.SchienenTyp)
+            m_TrapezAktiv = p_Vorlage.m_TrapezAktiv
+        End Sub
+
+
         Private m_TrapezAktiv As Boolean
 
         Public Overrides Function Copy() As Object
