@@ -6,6 +6,13 @@ Partial Public Class Haken
 
     Private m_MitAufsitz As Boolean
 
+    ' The hook kind the catalogue lists hold: its article number.
+    Public ReadOnly Property Art As String
+        Get
+            Return Me.Artikelnummer
+        End Get
+    End Property
+
     Default Public Property StatikWerteTabelle(ByVal p_MitAufsitz As Boolean) As Galnelio.Statik.StatikWerteTabelle
         Get
             ' The table is reloaded when nothing usable is cached or when the flag differs from
@@ -55,7 +62,7 @@ Partial Public Class Haken
     Public Function getBefestigungsmittel() As Calnovia.Typ.Befestigungsmittel
         If Me.istBiberschwanz() Then Return Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
         If Me.istHakenStandard() Then Return Calnovia.Typ.Befestigungsmittel.BITUMEN
-        If Me.istTegaHaken() Then Return Calnovia.Typ.Befestigungsmittel.TEGALIT
+        If Me.istTegalit() Then Return Calnovia.Typ.Befestigungsmittel.TEGALIT
         If Me.istStockschraube() Then
             ' The exact, case-sensitive Art compared here is checked only after the earlier checks
             ' have failed.

@@ -17,6 +17,13 @@ Namespace PVscout.BaseGestellsystem
 
         Protected Const c_XML_DACHEINDECKUNG As String = "Dacheindeckung"
         Protected Const c_XML_HAKENVARIANTE As String = "Hakenvariante"
+        Protected Const c_XML_ABSTANDPVMODULEHORIZONTAL_CM As String = "AbstandPVModuleHorizontal_mm"
+        Protected Const c_XML_ABSTANDPVMODULEVERTIKAL_CM As String = "AbstandPVModuleVertikal_mm"
+        Protected Const c_XML_STUETZENABSTAND_CM As String = "StuetzenAbstand_m"
+        Protected Const c_XML_SCHIENEN6METERVERWENDEN As String = "Schiene6MeterVerwenden"
+        Protected Const c_XML_MODULTYP As String = "UnterstuetzteModulType"
+        Protected Const c_XML_UNTERLEGPLATTEVERWENDEN As String = "UnterlegplatteVerwenden"
+        Protected Const c_XML_ASSEMBLYANDNAMESPACENAME As String = "Gestellsystem"
 
 #End Region
 

@@ -14,6 +14,10 @@ Namespace PVscout.Gestellsystem.Calnovia
     Partial Public Class ZweilaigigesKlemmsystem
         Inherits BasisGestellCalnovia
         Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
+        Private Const c_XML_ELEMENT_MODULTRAEGERSCHIENENTYP As String = "ModulTraegerschienentyp"
+        Private Const c_XML_ELEMENT_GRUNDTRAEGERSCHIENENTYP As String = "GrundTraegerschienentyp"
+        Private Const c_XML_ELEMENT_HOLZSCHRAUBE As String = "Holzschraube"
+        Private Const c_XML_ATTRIBUTE_TYPE As String = "Type"
 
         Public Sub New()
             MyBase.New()

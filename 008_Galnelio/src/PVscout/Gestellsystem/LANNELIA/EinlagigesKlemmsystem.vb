@@ -328,7 +328,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
             If bl Is Nothing Then Return Stueckliste
 
             'Schienen, die wirklich gebraucht werden
-            Dim Schienen As List(Of Schiene) = getDatabaseSchienenLANNELIA(Me.Schienentyp)
+            Dim Schienen As List(Of Schiene) = ModDatenbankLANNELIA.ber(Me.Schienentyp)
             Dim SchienenUebrig As Integer = 0
 
             Dim AnzahlSchienen As Integer

@@ -563,7 +563,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 											p_Schienen As List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem), _
 											p_SchienenTyp As Global.LANNELIA.Typ.Schienentyp, dachid As Integer)
 
-			Dim listeOptimierterSchienenlaengen As List(Of Global.LANNELIA.Artikel.Schiene) = ModDatenbankLANNELIA.getDatabaseSchienenLANNELIA(p_SchienenTyp)
+			Dim listeOptimierterSchienenlaengen As List(Of Global.LANNELIA.Artikel.Schiene) = ModDatenbankLANNELIA.ber(p_SchienenTyp)
 
 			Dim anzahlSchienenReststuecke As Integer = 0
 

@@ -39,6 +39,8 @@ Public Class EinlegeSystem
     ''' </summary>
     Private Const c_HORIZONTALABSTAND_M As Decimal = 0.005D
     Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.033D
+    Private Const c_XML_ELEMENT_MODULTRAEGERSCHIENENTYP As String = "ModulTraegerschienentyp"
+    Private Const c_XML_ELEMENT_GRUNDTRAEGERSCHIENENTYP As String = "GrundTraegerschienentyp"
 
     Private m_Einlegeschienentyp As Schienentyp
     Private m_GrundTraegerschienentyp As Schienentyp

@@ -364,7 +364,7 @@ Partial Public Class ZweilagigesKlemmsystem
     ''' rail and needs no connector.
     ''' </summary>
     Private Sub SchienenInStuecklisteHinzufuegen(ByRef r_stueLi As System.Collections.Generic.List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem), ByVal p_Schienen As System.Collections.Generic.List(Of Dachzeichnung.BedarfsListe.BedarfslisteItem), ByVal p_SchienenTyp As Schienentyp, ByVal dachid As Integer)
-        Dim schienenListe As List(Of Schiene) = ModDatenbankRALLATIX.getDatabaseSchienenRALLATIX(p_SchienenTyp)
+        Dim schienenListe As List(Of Schiene) = ModDatenbankRALLATIX.PassendeSchienenAusDB(p_SchienenTyp)
         Dim anzVerbinder As Integer = 0
         ' If the database has no rail of this type, no rail line is added and anzVerbinder stays
         ' 0, so no connectors or screws are added either.

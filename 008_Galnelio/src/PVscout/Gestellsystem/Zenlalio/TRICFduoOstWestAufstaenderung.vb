@@ -36,6 +36,12 @@ Namespace PVscout.Gestellsystem.Zenlalio
        Private m_SonnenEinfallswinkel_Grad As Integer
        Private m_Verschattungswickel_Grad As Double
        Private m_Reihenabstand_m As Double
+       Private Const _Aufstaenderungswinkel_Grad As String = "Aufstaenderungswinkel_Grad"
+       Private Const _Sonneneinfallswinkel_Grad As String = "SonnenEinfallswinkel_Grad"
+       Private Const _BreiteRevisionsgang_mm As String = "BreiteRevisionsgang_mm"
+       Private Const _Verschattungswickel_Grad As String = "Verschattungswickel_Grad"
+       Private Const _Reihenabstand_m As String = "Reihenabstand_m"
+       Private Const _BautenschutzAlu As String = "BautenschutzAlu"
        Private m_BreiteRevisionsgang_mm As Double
        Private m_BautenschutzAlu As Boolean
        Private m_AufstaenderungWinkel As Decimal

@@ -44,6 +44,13 @@ Namespace PVscout.Gestellsystem.elmenia
         Protected Const c_XML_ELEMENT_GESTELLBELEGUNG As String = "Gestellbelegung"
         Protected Const c_XML_ELEMENT_BAUTENSCHUTZ As String = "Bautenschutz"
         Protected Const c_XML_ATTRIBUT_TYP As String = "Typ"
+        Protected Const c_XML_ATTRIBUTE_TYPE As String = "Type"
+        Protected Const c_XML_ELEMENT_GELAENDEKATEGORIE As String = "Gelaendekategorie"
+        Protected Const c_XML_ELEMENT_WINDLASTZONE As String = "Windlastzone"
+        Protected Const c_XML_ELEMENT_SCHNEELASTZONE As String = "Schneelastzone"
+        Protected Const c_XML_VERFEINERUNGGK As String = "GelaendekategorieVerfeinerung"
+        Protected Const c_XML_ELEMENT_SCHIENENLAENGE As String = "Schienenlaenge_mm"
+        Protected Const c_XML_ELEMENT_DEHNUNGSFUGE As String = "Dehnungsfuge"
 
         Protected Const c_BEFESTIGUNGSSMITTEL_BREITE_M As Decimal = 0.1D
         Protected Const c_BEFESTIGUNGSSMITTEL_HOEHE_M As Decimal = 0.1D

@@ -23,6 +23,9 @@ Namespace PVscout.Gestellsystem.elmenia
 
         Private m_AufstaenderungsWinkel As Integer
         Private m_BautenschutzAlu As Boolean
+        Private m_SonnenEinfallswinkel_Grad As Integer
+        Private m_Verschattungswickel_Grad As Double
+        Private m_Reihenabstand_m As Double
 
         Public Property Sonneneinfallswinkwel_Grad() As Integer
             Get

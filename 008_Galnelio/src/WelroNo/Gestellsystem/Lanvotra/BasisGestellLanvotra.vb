@@ -407,7 +407,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
             ' articles. If a branch leaves one of them as "", that clamp is left out.
             Select Case p_aktuellerSchienentyp
                 Case ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp("BFN-47")
-                    Dim bfn = ModDatenbankLanvotra.bfn(p_aktuellerSchienentyp)
+                    Dim bfn = ModDatenbankLanvotra.getSortierteListeVonSchienenZuTyp(p_aktuellerSchienentyp)
                     For Each item As BedarfslisteItem In p_Schienen
                         ' Verpackungseinheit is read as a run length in mm. Every later threshold
                         ' is in metres and is based on rail pieces of 6.1 m.
@@ -482,7 +482,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
                 Case ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp("BF-47")
 
-                    Dim schienenListe = ModDatenbankLanvotra.bfn(p_aktuellerSchienentyp)
+                    Dim schienenListe = ModDatenbankLanvotra.getSortierteListeVonSchienenZuTyp(p_aktuellerSchienentyp)
 
                     For Each item As BedarfslisteItem In p_Schienen
                         Dim mmToM As Decimal = item.Verpackungseinheit / 1000 '<- umrechnen auf Meter
@@ -528,7 +528,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
                 ' are packed onto whole bars instead of being rounded per position.
                 Case ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp("71000754"), ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp("71000754_2")
                     ' * variable Schienenlängen
-                    Dim schienenListe As List(Of Global.Lanvotra.Artikel.Schiene) = ModDatenbankLanvotra.bfn(p_aktuellerSchienentyp)
+                    Dim schienenListe As List(Of Global.Lanvotra.Artikel.Schiene) = ModDatenbankLanvotra.getSortierteListeVonSchienenZuTyp(p_aktuellerSchienentyp)
                     If (schienenListe.Count > 0) Then
                         Dim MasterSchiene As Global.Lanvotra.Artikel.Schiene = schienenListe(0)
                         Dim anzahlBefestigungsschienen As Integer = 0
@@ -580,7 +580,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
                 Case ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp("76100963")
                     ' This branch never adds to anzahlSchienen, so no end clamp line is produced
                     ' even if an article were set.
-                    Dim schienenListe As List(Of Global.Lanvotra.Artikel.Schiene) = ModDatenbankLanvotra.bfn(p_aktuellerSchienentyp)
+                    Dim schienenListe As List(Of Global.Lanvotra.Artikel.Schiene) = ModDatenbankLanvotra.getSortierteListeVonSchienenZuTyp(p_aktuellerSchienentyp)
 
                     For Each item As BedarfslisteItem In p_Schienen
                         Dim mmToM As Decimal = item.Verpackungseinheit / 1000 ' umrechnen auf Meter
