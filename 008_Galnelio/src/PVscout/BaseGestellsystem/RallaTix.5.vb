@@ -106,11 +106,11 @@ Partial Public Class RallaTix
     ''' <summary>
     ''' Cuts every rail into stock pieces and returns clones of all of them in one flat list.
     ''' </summary>
-    Protected Function berechneListeIProfilZugesaegt(p_ListeSchienen As List(Of Dachzeichnung.Data.Rail), p_BevorzugteSchiene As IProfil, p_nurStangenWare As Boolean) As List(Of IProfil)
+    Protected Function berechneListeIProfilZugesaegt(p_ListeSchienen As List(Of Galnelio.Dachzeichnung.Data.Rail), p_BevorzugteSchiene As IProfil, p_nurStangenWare As Boolean) As List(Of IProfil)
 
         Dim re As New List(Of IProfil)
 
-        For Each it As Dachzeichnung.Data.Item In p_ListeSchienen
+        For Each it As Galnelio.Dachzeichnung.Data.Item In p_ListeSchienen
             Dim listeIProfil As New List(Of IProfil)
             listeIProfil = getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
 
@@ -135,12 +135,12 @@ Partial Public Class RallaTix
     ''' Lays each rail's cut pieces along it and returns one Rail item per piece, with its start
     ''' offset in metres along the source rail.
     ''' </summary>
-    Protected Function berechneListeDachzeichnungItemZugesaegt(p_ListeSchienen As List(Of Dachzeichnung.Data.Rail), p_WechselErlaubt As Boolean, p_BevorzugteSchiene As IProfil, p_nurStangenWare As Boolean) As List(Of Dachzeichnung.Data.Rail)
+    Protected Function berechneListeDachzeichnungItemZugesaegt(p_ListeSchienen As List(Of Galnelio.Dachzeichnung.Data.Rail), p_WechselErlaubt As Boolean, p_BevorzugteSchiene As IProfil, p_nurStangenWare As Boolean) As List(Of Galnelio.Dachzeichnung.Data.Rail)
 
-        Dim re As New List(Of Dachzeichnung.Data.Rail)
+        Dim re As New List(Of Galnelio.Dachzeichnung.Data.Rail)
 
         Dim wechseln As Boolean = False
-        For Each it As Dachzeichnung.Data.Item In p_ListeSchienen
+        For Each it As Galnelio.Dachzeichnung.Data.Item In p_ListeSchienen
             Dim listeIProfil As List(Of IProfil)
             listeIProfil = getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
 

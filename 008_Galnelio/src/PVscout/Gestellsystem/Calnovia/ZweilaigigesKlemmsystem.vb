@@ -18,6 +18,9 @@ Namespace PVscout.Gestellsystem.Calnovia
         Private Const c_XML_ELEMENT_GRUNDTRAEGERSCHIENENTYP As String = "GrundTraegerschienentyp"
         Private Const c_XML_ELEMENT_HOLZSCHRAUBE As String = "Holzschraube"
         Private Const c_XML_ATTRIBUTE_TYPE As String = "Type"
+        Private Shared c_ENDKLEMMABSTAND_M As Decimal
+        Private Shared c_MAX_SCHIENENLAENGE_M As Decimal
+        Private Shared c_MIN_SCHIENENLAENGE_M As Decimal
 
         Public Sub New()
             MyBase.New()
@@ -187,7 +190,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal
+        Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal Implements IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 ' The value matches c_MAX_SCHIENENLAENGE_M. MaximaleFelddimension_m uses it for
                 ' both sides of the field.
@@ -195,7 +198,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal
+        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0.1D
             End Get

@@ -37,6 +37,13 @@ Namespace PVscout.Gestellsystem.IXRATEC
         Private m_Schienentyp As Global.IXRATEC.Typ.Schienentyp
         Private m_TrapezAktiv As Boolean
 
+        Private Shared c_MITTELKLEMMASTAND_M As Decimal
+        Private Shared c_ENDKLEMMABSTAND_M As Decimal
+        Private Shared c_MIN_SCHIENENLAENGE_M As Decimal
+        Private Shared c_TOLERANZ_M As Decimal
+        Private Shared c_MAX_SCHIENENLAENGE_M As Decimal
+        Private Shared c_SCHIENENBREITEEINDIMENSIONAL As Decimal
+
 #Region "Initialisierer"
 
         Shared Sub New()

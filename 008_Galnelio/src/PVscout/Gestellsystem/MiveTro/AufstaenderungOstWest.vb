@@ -367,7 +367,7 @@ Partial Public Class AufstaenderungOstWest
                 ElseIf addModulparameter.StartPosition IsNot Nothing AndAlso Not addModulparameter.DachVoll AndAlso addModulparameter.Reihen > 0 AndAlso addModulparameter.Spalten > 0 Then
 
                     'Reihen und Spalten sind vorgegeben
-                    Select Case addModulparameter.StartPosition
+                    Select Case CType(addModulparameter.StartPosition, Galnelio.Dachzeichnung.Typ.StartPosition)
 
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.LINKSOBEN
                             l_startX_mm = CInt(l_re.RandLinks_cm * 10)
@@ -440,7 +440,7 @@ Partial Public Class AufstaenderungOstWest
                 Else
 
                     'den gewählten Bereich füllen
-                    Select Case addModulparameter.StartPosition
+                    Select Case CType(addModulparameter.StartPosition, Galnelio.Dachzeichnung.Typ.StartPosition)
 
                         ' Fills the selected region, starting from the chosen corner toward the
                         ' opposite one.
