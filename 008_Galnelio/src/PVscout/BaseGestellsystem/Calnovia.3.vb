@@ -189,22 +189,22 @@ Namespace PVscout.BaseGestellsystem
             If Haken Is Nothing Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.NICHTBERUECKSICHTIGT
 
-            ElseIf tmpHaken.produktnummer = 340006 Then
+            ElseIf tmpHaken.Artikelnummer = 340006 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
-            ElseIf tmpHaken.produktnummer = 340030 Then
+            ElseIf tmpHaken.Artikelnummer = 340030 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
-            ElseIf tmpHaken.produktnummer = 340054 Then
+            ElseIf tmpHaken.Artikelnummer = 340054 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
-            ElseIf tmpHaken.produktnummer = 340078 Then
+            ElseIf tmpHaken.Artikelnummer = 340078 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
-            ElseIf tmpHaken.produktnummer = 340102 Then
+            ElseIf tmpHaken.Artikelnummer = 340102 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
-            ElseIf tmpHaken.produktnummer = 340126 Then
+            ElseIf tmpHaken.Artikelnummer = 340126 Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
 
             Else

@@ -84,17 +84,17 @@ Namespace PVscout.BaseGestellsystem
                 Dim ergebnis As String = Art_Kennung
                 ' The east-west variant is tested first, and its suffix excludes every other
                 ' suffix.
-                If TypeOf Me.getDachGestellsystem_InfoObj() Is Global.PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest Then
+                If TypeOf Me.IGestellsystem Is Global.PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest Then
                     ergebnis &= " <" & "OW-Aufständerung" & "> "
                 Else
                     If Me.istGestellTrapezQF() Then
                         ergebnis &= " <" & "Trapez" & "> "
-                    ElseIf TypeOf Me.getDachGestellsystem_InfoObj() Is Global.PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung Then
+                    ElseIf TypeOf Me.IGestellsystem Is Global.PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung Then
                         ergebnis &= " <" & Tools.ClsZufall.ergebnisMitZufall("Neu") & "> "
                     End If
-                    If TypeOf Me.getDachGestellsystem_InfoObj() Is Global.PVscout.Gestellsystem.Obrotor.Trapez Then
+                    If TypeOf Me.IGestellsystem Is Global.PVscout.Gestellsystem.Obrotor.Trapez Then
                         ergebnis &= " <" & Tools.ClsZufall.ergebnisMitZufall("Anpassung bald nutzen") & "> "
-                    ElseIf Me.getDachGestellsystem_InfoObj() Is Nothing Then
+                    ElseIf Me.IGestellsystem Is Nothing Then
                         Return Art_Kennung
                     End If
                 End If
@@ -128,7 +128,7 @@ Namespace PVscout.BaseGestellsystem
         Public Overrides Function istAufstaenderung() As Boolean
             ' True only for AUFSTAENDERUNG_MACH1. The east-west mounting type is reported by
             ' istAufstaenderungOstWest instead.
-            If Me.Gestellsysemtype = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1 Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1 Then
                 Return True
             End If
             Return False
@@ -136,19 +136,19 @@ Namespace PVscout.BaseGestellsystem
         Public Function istGestellTrapezQF() As Boolean
             ' Landscape (QF) means trapezoid type and not portrait. istGestellTrapezHF covers the
             ' portrait case.
-            If Me.Gestellsysemtype = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Not Me.istHochformat() Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Not Me.istHochformat() Then
                 Return True
             End If
             Return False
         End Function
         Public Function istGestellTrapezHF() As Boolean
-            If Me.Gestellsysemtype = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Me.istHochformat() Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Me.istHochformat() Then
                 Return True
             End If
             Return False
         End Function
         Public Function istAufstaenderungOstWest() As Boolean
-            If Me.Gestellsysemtype = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST Then
                 Return True
             End If
             Return False
@@ -236,27 +236,27 @@ Namespace PVscout.BaseGestellsystem
         ''' roles against getModulBreite_m. Without a module, both return 0.
         ''' </summary>
         Private Function getModulHoehe_m(ByVal p_Hochkant As Boolean) As Decimal
-            If Me.m_PVModul Is Nothing Then
+            If Me.m_Modul Is Nothing Then
                 Return 0
             End If
 
             If p_Hochkant Then
                 ' Millimetres to metres. Example: 1000 mm gives 1 m.
-                Return Me.m_PVModul.breite_mm / 1000
+                Return Me.m_Modul.breite_mm / 1000
             Else
-                Return Me.m_PVModul.laenge_mm / 1000
+                Return Me.m_Modul.laenge_mm / 1000
             End If
 
         End Function
         Private Function getModulBreite_m(ByVal p_Hochkant As Boolean) As Decimal
-            If Me.m_PVModul Is Nothing Then
+            If Me.m_Modul Is Nothing Then
                 Return 0
             End If
 
             If p_Hochkant Then
-                Return Me.m_PVModul.laenge_mm / 1000
+                Return Me.m_Modul.laenge_mm / 1000
             Else
-                Return Me.m_PVModul.breite_mm / 1000
+                Return Me.m_Modul.breite_mm / 1000
             End If
         End Function
 

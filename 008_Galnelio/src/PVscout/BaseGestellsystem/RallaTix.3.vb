@@ -33,17 +33,17 @@ Partial Public Class RallaTix
 
         ' All six listed hook keys map to the same fastening type. Any other key falls through to
         ' NICHTBERUECKSICHTIGT.
-        If klemme.getKey = "340006" Then        'universal Runddachhaken
+        If klemme.Artikelnummer = "340006" Then        'universal Runddachhaken
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
-        ElseIf klemme.getKey = "340030" Then    'Universal-Sparrenhaken
+        ElseIf klemme.Artikelnummer = "340030" Then    'Universal-Sparrenhaken
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
-        ElseIf klemme.getKey = "340054" Then    'roter pfannenhaken
+        ElseIf klemme.Artikelnummer = "340054" Then    'roter pfannenhaken
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
-        ElseIf klemme.getKey = "340078" Then    'Dachhaken Dimension: 270-300Ziegelhöhe up to 300Ziegelhöhe
+        ElseIf klemme.Artikelnummer = "340078" Then    'Dachhaken Dimension: 270-300Ziegelhöhe up to 300Ziegelhöhe
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
-        ElseIf klemme.getKey = "340102" Then    'Universalhaken 180-290Ziegelhöhe up to 180Ziegelhöhe
+        ElseIf klemme.Artikelnummer = "340102" Then    'Universalhaken 180-290Ziegelhöhe up to 180Ziegelhöhe
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
-        ElseIf klemme.getKey = "340126" Then    'Haken-Satz
+        ElseIf klemme.Artikelnummer = "340126" Then    'Haken-Satz
             Return Global.Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ
         End If
 

@@ -286,9 +286,9 @@ Namespace PVscout.Gestellsystem.Calnovia
         ' Branch order must match DachKonstruktionenAusrichtungVertikal: seams fastened on the
         ' covering first, then rafter roofs, otherwise horizontal structures.
         If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
-          Return Me.getVertikaleDk(Typ.Dachkonstruktion.BLECHDACH)
-        ElseIf Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
-          Return Me.getVertikaleDk(Typ.Dachkonstruktion.SPARRENDACH)
+          Return Me.getVertikaleDk(Galnelio.Typ.Dachkonstruktion.BLECHDACH)
+        ElseIf Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+          Return Me.getVertikaleDk(Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
         Else
           Return Me.getHorizontaleDk
         End If
@@ -299,7 +299,7 @@ Namespace PVscout.Gestellsystem.Calnovia
       Get
         If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
           Return True
-        ElseIf Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.SPARRENDACH Then
+        ElseIf Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
           Return True
         Else
           Return False
@@ -444,10 +444,10 @@ Namespace PVscout.Gestellsystem.Calnovia
       ' Only purlin roofs are checked with a cantilever: without seams, or with seams when
       ' fastening does not go into the covering.
       If Me.DatenZeichnung.HochsickenAnzeigen AndAlso _
-         Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso _
+         Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso _
          Not Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
         ohneKragarm = False
-      ElseIf Me.DatenZeichnung.DachKonstruktion = Typ.Dachkonstruktion.PFETTENDACH AndAlso _
+      ElseIf Me.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso _
              Not Me.DatenZeichnung.HochsickenAnzeigen Then
         ohneKragarm = False
       End If
