@@ -3,7 +3,7 @@ Imports Galnelio.Artikel
 
 Namespace PVscout.BaseGestellsystem
 Partial Public Class Calnovia
-    Inherits Global.WelroNo.Dachzeichnung.BaseGestellsystem
+    Inherits WelroNo.Dachzeichnung.BaseGestellsystem
 
     Private Function getEndKlemme(ByVal p_PVModul As PVModul) As Klemme
         Dim EndKlemme As Klemme = Nothing

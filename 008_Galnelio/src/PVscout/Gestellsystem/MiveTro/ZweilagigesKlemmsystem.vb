@@ -348,9 +348,9 @@ Namespace PVscout.Gestellsystem.MiveTro
             Dim lListe As List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem) = MyBase.getStueckliste(p_Dachzeichung)
 
             'Kurze varaiablen Namen
-            Dim l_Dachzeichung As Dachzeichnung.Data.Dachzeichnung = DirectCast(p_Dachzeichung, Dachzeichnung.Data.Dachzeichnung)
+            Dim l_Dachzeichung As Galnelio.Dachzeichnung.Data.Dachzeichnung = DirectCast(p_Dachzeichung, Galnelio.Dachzeichnung.Data.Dachzeichnung)
 
-            Dim l_Bedarfsliste As Dachzeichnung.BedarfsListe.BedarfsListe = l_Dachzeichung.BedarfsListe
+            Dim l_Bedarfsliste As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = l_Dachzeichung.BedarfsListe
             If l_Bedarfsliste Is Nothing Then
                 Return lListe
             End If

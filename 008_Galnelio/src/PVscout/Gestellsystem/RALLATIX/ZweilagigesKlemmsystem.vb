@@ -310,8 +310,8 @@ Partial Public Class ZweilagigesKlemmsystem
     Public Overrides Function getStueckliste(p_Dachzeichung As Object) As System.Collections.Generic.List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem)
         ' Starts from the base parts list. Without a demand list, that list is returned unchanged.
         Dim stueliAufgeklappt As List(Of IBillOfMaterialsItem) = MyBase.getStueckliste(p_Dachzeichung)
-        Dim dz As Dachzeichnung.Data.Dachzeichnung = p_Dachzeichung
-        Dim bedListe As Dachzeichnung.BedarfsListe.BedarfsListe = dz.BedarfsListe
+        Dim dz As Galnelio.Dachzeichnung.Data.Dachzeichnung = p_Dachzeichung
+        Dim bedListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = dz.BedarfsListe
         If bedListe Is Nothing Then Return stueliAufgeklappt
 
 
@@ -329,7 +329,7 @@ Partial Public Class ZweilagigesKlemmsystem
         ' counted in the demand list. Rail length plays no part in this count.
         If istZ1Kreuzverbinder(Me.GrundTraegerschienentyp, Me.ModulTraegerschienentyp) AndAlso Not dz.ModulAusrichtungHochkant Then
             Dim anzSchienen As Integer = 0
-            For Each item As Dachzeichnung.BedarfsListe.BedarfslisteItem In bedListe.ListeQuerMontageSchienen
+            For Each item As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In bedListe.ListeQuerMontageSchienen
                 anzSchienen += item.Anzahl
             Next
 
@@ -343,7 +343,7 @@ Partial Public Class ZweilagigesKlemmsystem
         ' as separate lines.
         If istBfmEinschubhalter Then
             Dim anzSchienen As Integer = 0
-            For Each item As Dachzeichnung.BedarfsListe.BedarfslisteItem In bedListe.ListeGrundMontageSchienen
+            For Each item As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In bedListe.ListeGrundMontageSchienen
                 anzSchienen += item.Anzahl
             Next
 
@@ -363,7 +363,7 @@ Partial Public Class ZweilagigesKlemmsystem
     ''' needs 2 connectors. A 12 m run takes 2 rails and needs 1 connector. A 4 m run takes no whole
     ''' rail and needs no connector.
     ''' </summary>
-    Private Sub SchienenInStuecklisteHinzufuegen(ByRef r_stueLi As System.Collections.Generic.List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem), ByVal p_Schienen As System.Collections.Generic.List(Of Dachzeichnung.BedarfsListe.BedarfslisteItem), ByVal p_SchienenTyp As Schienentyp, ByVal dachid As Integer)
+    Private Sub SchienenInStuecklisteHinzufuegen(ByRef r_stueLi As System.Collections.Generic.List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem), ByVal p_Schienen As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem), ByVal p_SchienenTyp As Schienentyp, ByVal dachid As Integer)
         Dim schienenListe As List(Of Schiene) = ModDatenbankRALLATIX.PassendeSchienenAusDB(p_SchienenTyp)
         Dim anzVerbinder As Integer = 0
         ' If the database has no rail of this type, no rail line is added and anzVerbinder stays
@@ -373,7 +373,7 @@ Partial Public Class ZweilagigesKlemmsystem
             Dim anzSchiene As Integer = 0
             Dim schienenreste As New List(Of Decimal)
             Dim schienenlaenge As Double = schiene.SchienenLaenge_mm / 1000
-            For Each elem As Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
+            For Each elem As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                 Dim summeV As Integer = 0
                 For i = 1 To elem.Anzahl
                     Dim schienenrestlaenge As Double

@@ -341,7 +341,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             ' The base class items come first, and the rails and clamps of this rack are appended
             ' to that list.
             Dim ret As List(Of IBillOfMaterialsItem) = MyBase.getStueckliste(p_Dachzeichung)
-            Dim DZ As Dachzeichnung.Data.Dachzeichnung = DirectCast(p_Dachzeichung, Dachzeichnung.Data.Dachzeichnung)
+            Dim DZ As Galnelio.Dachzeichnung.Data.Dachzeichnung = DirectCast(p_Dachzeichung, Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Dim Liste = DZ.BedarfsListe
             ' Without a demand list only the base class items are returned.
             If Liste Is Nothing Then

@@ -89,7 +89,7 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return 0.01D
             End Get
         End Property
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.EndklemmAbstand_m
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return c_ENDKLEMMABSTAND_M
             End Get
@@ -99,7 +99,7 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return Me.getHakenProQm
             End Get
         End Property
-        Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.KragarmEindimensional_m
+        Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 Return 0.3D
             End Get
@@ -149,7 +149,7 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return c_MAX_SCHIENENLAENGE_M
             End Get
         End Property
-        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.SchienenbreiteEindimensional_m
+        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return c_SCHIENENBREITEEINDIMENSIONAL
             End Get
