@@ -81,9 +81,9 @@ Partial Public Class Calnovia
                 hoehenString = isoBeilagscheibeString
         End Select
 
-        hoehenArtikel = ArtikelHelper.getArtikel(hoehenString)
-        schraubenArtikel = ArtikelHelper.getArtikel(schraubenString)
-        zusatzArtikel = ArtikelHelper.getArtikel(zusatzString)
+        hoehenArtikel = ModPVscout.getArtikelAusDB(hoehenString)
+        schraubenArtikel = ModPVscout.getArtikelAusDB(schraubenString)
+        zusatzArtikel = ModPVscout.getArtikelAusDB(zusatzString)
 
         ' Each clamp, end or middle, gets one of each accessory. For example, 4 end and 10 middle
         ' clamps give 14.
@@ -219,41 +219,41 @@ Partial Public Class Calnovia
         schienenListe = New List(Of Galnelio.Interface.Statik.IProfil)
 
         If Me.istStandardSchienensystem Then
-            schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
+            schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
             ' The cross rail is offered for cutting only when the system uses cross rails.
             If Me.mitQuerschiene Then
-                schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
+                schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
             End If
             Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = schienenListe
-            Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
+            Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
 
         ElseIf Me.istSpezialSchienensystem Then
 
             ' The prefix test ignores case and surrounding spaces of the base rail article number.
             ' p_Grundschiene is read only in this branch.
             If p_Grundschiene.Artikelnummer.Trim().ToUpper().StartsWith(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(360720)) Then
-                schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388096)), IProfil))
+                schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388096)), IProfil))
                 If Me.mitQuerschiene Then
-                    schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388120)), IProfil))
+                    schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388120)), IProfil))
                 End If
                 Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = schienenListe
-                Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ArtikelHelper.getArtikel(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388072)), IProfil)
+                Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ModPVscout.getArtikelAusDB(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(388072)), IProfil)
             Else
-                schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
+                schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
                 If Me.mitQuerschiene Then
-                    schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
+                    schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
                 End If
                 Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = schienenListe
-                Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
+                Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
             End If
 
         ElseIf Me.istAlternativSchienensystem Then
-            schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
+            schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerGrundschiene), IProfil))
             If Me.mitQuerschiene Then
-                schienenListe.Add(DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
+                schienenListe.Add(DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerQuerschiene), IProfil))
             End If
             Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = schienenListe
-            Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ArtikelHelper.getArtikel(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
+            Global.Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = DirectCast(ModPVscout.getArtikelAusDB(Me.Schienensystem.ArtikelnummerZuschnitt), IProfil)
         End If
     End Sub
 End Class

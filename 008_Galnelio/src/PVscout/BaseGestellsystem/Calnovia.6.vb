@@ -34,20 +34,20 @@ Partial Public Class Calnovia
 
             If CDec(p_PVModul.DickeMitKlammer_mm) < 35 Then
 
-                Return Artikeldatenbank.getArtikel(340174)
+                Return ModPVscout.getArtikelAusDB(340174)
 
             ElseIf CDec(p_PVModul.DickeMitKlammer_mm) < 46 Then
                 ' Without middle clamps the same article serves both the 35 to 46 mm and the 46 to
                 ' 51 mm ranges.
                 If p_AnzahlMittelklemmen = 0 Then
-                    Return Artikeldatenbank.getArtikel(340222)
+                    Return ModPVscout.getArtikelAusDB(340222)
                 Else
-                    Return Artikeldatenbank.getArtikel(340150)
+                    Return ModPVscout.getArtikelAusDB(340150)
                 End If
 
             ElseIf CDec(p_PVModul.DickeMitKlammer_mm) < 51 Then
                 If p_AnzahlMittelklemmen = 0 Then
-                    Return Artikeldatenbank.getArtikel(340222)
+                    Return ModPVscout.getArtikelAusDB(340222)
                 Else
                     Return Nothing
                 End If

@@ -25,17 +25,17 @@ Partial Public Class RallaTix
 
         ' An unknown height gets the same article as the 46 to 51 band.
         If istModulhoeheUnbekannt(p_PVModul) Then
-            Return artikelliste.gibArtikelNachArtikelnummer(340150)
+            Return ModPVscout.getArtikelAusDB(340150)
         End If
 
         If (PVModulbreite(p_PVModul) >= 31 AndAlso PVModulbreite(p_PVModul) <= 35) OrElse (p_AnzahlMittelklemmen = 0 AndAlso PVModulbreite(p_PVModul) >= 13 AndAlso PVModulbreite(p_PVModul) <= 17 AndAlso p_PVModul.Rahmen = PVModulrahmen.RAHMEN) Then
-            Return artikelliste.gibArtikelNachArtikelnummer(340174)
+            Return ModPVscout.getArtikelAusDB(340174)
         ElseIf (PVModulbreite(p_PVModul) >= 36 AndAlso PVModulbreite(p_PVModul) <= 40) OrElse (p_AnzahlMittelklemmen = 0 AndAlso PVModulbreite(p_PVModul) >= 18 AndAlso PVModulbreite(p_PVModul) <= 22 AndAlso p_PVModul.Rahmen = PVModulrahmen.RAHMEN) Then
-            Return artikelliste.gibArtikelNachArtikelnummer(340198)
+            Return ModPVscout.getArtikelAusDB(340198)
         ElseIf (PVModulbreite(p_PVModul) >= 41 AndAlso PVModulbreite(p_PVModul) <= 45) OrElse (p_AnzahlMittelklemmen = 0 AndAlso PVModulbreite(p_PVModul) >= 23 AndAlso PVModulbreite(p_PVModul) <= 27 AndAlso p_PVModul.Rahmen = PVModulrahmen.RAHMEN) Then
-            Return artikelliste.gibArtikelNachArtikelnummer(340222)
+            Return ModPVscout.getArtikelAusDB(340222)
         ElseIf (PVModulbreite(p_PVModul) >= 46 AndAlso PVModulbreite(p_PVModul) <= 51) OrElse (p_AnzahlMittelklemmen = 0 AndAlso PVModulbreite(p_PVModul) >= 28 AndAlso PVModulbreite(p_PVModul) <= 30 AndAlso p_PVModul.Rahmen = PVModulrahmen.RAHMEN) Then
-            Return artikelliste.gibArtikelNachArtikelnummer(340150)
+            Return ModPVscout.getArtikelAusDB(340150)
         End If
 
         ' Values outside every band, and null modules, give Nothing.
