@@ -56,7 +56,7 @@ Namespace PVscout.BaseGestellsystem
             iGSys = Nothing
             ' CType passes Nothing through, but throws InvalidCastException if Haken holds a hook
             ' of another type. The same applies to Schraube and Stuetze.
-            myHaken = CType(Haken, Global.Calnovia.Artikel.Haken)
+            myHaken = CType(Dachhaken, Global.Calnovia.Artikel.Haken)
             myModul = p_modul
             myWinddruck_kN_m2 = p_Winddruck_kN_m2
             mySchneelast_kN_m2 = p_SchneelastAmBoden_kN_m2
@@ -182,11 +182,11 @@ Namespace PVscout.BaseGestellsystem
         ''' <returns> Dacheindeckung </returns>
         Public Function getDacheindeckung() As Global.Calnovia.Typ.Befestigungsmittel
             Dim tmpHaken As Global.Calnovia.Artikel.Haken
-            tmpHaken = TryCast(Haken, Global.Calnovia.Artikel.Haken)
+            tmpHaken = TryCast(Dachhaken, Global.Calnovia.Artikel.Haken)
 
             ' These six product numbers map to BIBERSCHWANZ. A missing hook and every other number
             ' give NICHTBERUECKSICHTIGT.
-            If Haken Is Nothing Then
+            If Dachhaken Is Nothing Then
                 Return Global.Calnovia.Typ.Befestigungsmittel.NICHTBERUECKSICHTIGT
 
             ElseIf tmpHaken.Artikelnummer = 340006 Then

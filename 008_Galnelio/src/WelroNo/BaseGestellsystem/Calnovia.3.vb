@@ -190,7 +190,7 @@ Namespace PVscout.BaseGestellsystem
             End If
 
             ' Haken
-            If Not DirectCast(p_objA.getDachHaken, Global.Calnovia.Artikel.Haken) = DirectCast(p_objB.getDachHaken, Global.Calnovia.Artikel.Haken) _
+            If Not DirectCast(p_objA.Dachhaken, Global.Calnovia.Artikel.Haken) = DirectCast(p_objB.Dachhaken, Global.Calnovia.Artikel.Haken) _
                 OrElse p_objA.HakengroesseVorschrieben <> p_objB.HakengroesseVorschrieben Then
                 ' Reached on a differing hook or hook size rule. If either hook is of another type
                 ' than a Calnovia hook, the DirectCast in the test throws InvalidCastException
@@ -248,15 +248,15 @@ Namespace PVscout.BaseGestellsystem
         ''' <returns>True, wenn die Befestigung auf der Dacheindeckung erfolgt</returns>
         Public Overrides Function istBefestiungAufDachEindeckung() As Boolean
             ' Without a hook there is no fastening on the covering.
-            If Me.getDachHaken Is Nothing Then
+            If Me.Dachhaken Is Nothing Then
                 Return False
             End If
             ' Only Calnovia hooks can return True. Any other hook type gives False even if it
             ' reports being on the covering.
-            If TypeOf Me.getDachHaken Is Global.Calnovia.Artikel.Haken Then
+            If TypeOf Me.Dachhaken Is Global.Calnovia.Artikel.Haken Then
                 ' A mounting hook counts as fastened on the covering whatever istAufDachEindeckung
                 ' says.
-                If Me.getDachHaken.istAufDachEindeckung OrElse DirectCast(Me.getDachHaken, Global.Calnovia.Artikel.Haken).istMontagehaken Then
+                If Me.Dachhaken.istAufDachEindeckung OrElse DirectCast(Me.Dachhaken, Global.Calnovia.Artikel.Haken).istMontagehaken Then
                     Return True
                 Else
                     Return False
