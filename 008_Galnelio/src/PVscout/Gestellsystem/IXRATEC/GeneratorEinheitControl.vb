@@ -17,6 +17,11 @@ Namespace PVscout.Gestellsystem.IXRATEC
         Private m_ID_ObererNachbar As Int32
         Private m_ID_UntererNachbar As Int32
 #Region "Konstruktor"
+        ' A unit the system lays anew takes the next free unit number.
+        Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+            Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+        End Sub
+
         Public Sub New(ByVal id As Int32, ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
             MyBase.New(id, pvmodule, zusammenhaengendeElemente)
             m_LinkerNachbar = LinkerNachbar

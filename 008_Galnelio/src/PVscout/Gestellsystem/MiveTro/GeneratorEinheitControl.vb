@@ -16,6 +16,11 @@ Namespace PVscout.Gestellsystem.MiveTro
     Public Class GeneratorEinheitControl : Inherits Controls.BasisEinheit
 
 #Region "  Member "
+        ' A unit the system lays anew takes the next free unit number.
+        Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+            Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+        End Sub
+
         Public Sub New(id As Integer, pvmodule As IList(Of Controls.PVModul),
                        zusammenhaengendeElemente As IList(Of IList(Of Controls.PVModul)))
             MyBase.New(id, pvmodule, zusammenhaengendeElemente)

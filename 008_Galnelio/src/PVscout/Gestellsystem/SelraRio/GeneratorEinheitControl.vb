@@ -20,6 +20,11 @@ Public Class GeneratorEinheitControl
     Dim m_ID_ObererNachbar As Integer
     Dim m_ID_UntererNachbar As Integer
 
+    ' A unit the system lays anew takes the next free unit number.
+    Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+        Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+    End Sub
+
     Sub New(ByVal id As Integer, ByVal pvmodule As IList(Of PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of PVModul)))
         MyBase.New(id, pvmodule, zusammenhaengendeElemente)
 

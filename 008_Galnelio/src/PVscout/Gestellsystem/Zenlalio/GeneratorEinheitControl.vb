@@ -13,6 +13,11 @@ Namespace PVscout.Gestellsystem.Zenlalio
 Public Class GeneratorEinheitControl
     Inherits BasisEinheit
 
+    ' A unit the system lays anew takes the next free unit number.
+    Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+        Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+    End Sub
+
     Public Sub New(ByVal id As Integer, ByVal pvmodule As IList(Of PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of PVModul)))
         MyBase.New(id, pvmodule, zusammenhaengendeElemente)
 
