@@ -6,6 +6,8 @@ Namespace Galnelio
 Public Class BasisKlasse
     Implements Xml.Serialization.IXmlSerializable, ICloneable
 
+    Public Const c_XML_ATTRIBUT_ASSEMBLYQUALIFIEDNAME As String = "AssemblyQualifiedName"
+
     ''' <summary>
     ''' Standard Konsturktor
     ''' </summary>
