@@ -56,6 +56,10 @@ Namespace PVscout.Gestellsystem.Welvotia
         Private m_LaengeModulOhneRahmen_mm As Double
 
         Private m_GarlerenVarianteModulOhneRahmen As String
+        ' An empty system, filled by ReadXml or by the properties (BaseGestellsystem.Welvotia.GarlerenGestell).
+        Public Sub New()
+        End Sub
+
         Sub New(ByVal p_Modul As PVModul, _
                 ByVal p_Winddruck_kN_pro_m2 As Decimal, _
                 ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, _
