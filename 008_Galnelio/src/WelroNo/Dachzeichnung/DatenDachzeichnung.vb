@@ -116,7 +116,7 @@ Namespace PVscout.Dachzeichnung
                             ' constructor. A type without one makes InvokeMember throw
                             ' MissingMethodException.
                             Me.m_BaseGestellsystem = CType(gestellTyp.InvokeMember(Nothing, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), BaseGestellsystem)
-                            Me.m_BaseGestellsystem.Read_Gestell(p_reader)
+                            Me.m_BaseGestellsystem.ReadXml(p_reader)
                         End If
                     Else
                         ' The raw attribute is kept in GestellTypeEinlesen for every type handled
@@ -127,24 +127,23 @@ Namespace PVscout.Dachzeichnung
                         ' before the substring test for "Obrotor".
                         If (p_reader.GetAttribute("Typ") = "Calnovia") Then
                             m_BaseGestellsystem = New WelroNo.BaseGestellsystem.Calnovia
-                            m_BaseGestellsystem.Read_Gestell(p_reader)
+                            m_BaseGestellsystem.ReadXml(p_reader)
 
                         ElseIf (p_reader.GetAttribute("Typ") = "MelvaTo_OneFitsAll") Then
                             m_BaseGestellsystem = New WelroNo.BaseGestellsystem.MelvaTo_OneFitsAll
-                            m_BaseGestellsystem.Read_Gestell(p_reader)
+                            m_BaseGestellsystem.ReadXml(p_reader)
 
                         ElseIf p_reader.GetAttribute("Typ").Contains("Obrotor") Then
                             gestellTypName = p_reader.GetAttribute("Typ")
                             m_BaseGestellsystem = New WelroNo.BaseGestellsystem.Obrotor
-                            m_BaseGestellsystem.Read_Gestell(p_reader)
+                            m_BaseGestellsystem.ReadXml(p_reader)
 
-                            ' The Obrotor subtype is set after Read_Gestell, and only for these
-                            ' two name fragments. Any other Obrotor name gets no SetGestellTyp
-                            ' call.
+                            ' The Obrotor subtype (GsysArt) is set after ReadXml, and only for these
+                            ' two name fragments. Any other Obrotor name keeps the GsysArt it read.
                             If gestellTypName.Contains("Aufstaenderung_Mach1") Then
-                                CType(m_BaseGestellsystem, WelroNo.BaseGestellsystem.Obrotor).SetGestellTyp(Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1)
+                                CType(m_BaseGestellsystem, WelroNo.BaseGestellsystem.Obrotor).GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
                             ElseIf gestellTypName.Contains("Aufstaenderung_OstWest") Then
-                                CType(m_BaseGestellsystem, WelroNo.BaseGestellsystem.Obrotor).SetGestellTyp(Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST)
+                                CType(m_BaseGestellsystem, WelroNo.BaseGestellsystem.Obrotor).GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST
                             End If
 
                         Else
