@@ -467,6 +467,22 @@ Public Class Kontakt
         End Set
     End Property
 
+    ''' <summary>Der Adressblock eines Herstellers im Ausdruck: Firma, zweite Anrede, Ansprechpartner, PLZ und Ort, Website (gehalten); Telefax ist Fax.</summary>
+    Public Property Firma As String
+    Public Property Anrede2 As String
+    Public Property Ansprechpartner As String
+    Public Property PLZ_Ort As String
+    Public Property Internet_CompanyWebsite As String
+
+    Public Property Telefax() As String
+        Get
+            Return Me.Fax
+        End Get
+        Set(ByVal value As String)
+            Me.Fax = value
+        End Set
+    End Property
+
     Public Property TelefonMobil() As String
         Get
             Return Me.Mobil

@@ -342,7 +342,7 @@ Namespace Galnelio.Standort
         Private Sub setLand(ByVal p_Wert As String)
             m_Land = p_Wert
         End Sub
-        Private Function getLand() As String
+        Public Function getLand() As String
             Return m_Land
         End Function
         Private Sub setPLZ(ByVal p_Wert As String)

@@ -14,6 +14,19 @@ Namespace Galnelio.Typ
             funcGetTextByNr = p_funcGetTextByNr
         End Sub
 
+        ''' <summary>Alle Kabelmaterialien, Verlegearten und Sicherungstypen (die gemeinsamen Einträge jeder Klasse), für die Auswahlen.</summary>
+        Public Function bieteAlleKabeltypen() As Kabelmaterial()
+            Return New Kabelmaterial() {Kabelmaterial.KUPFER, Kabelmaterial.ALUMINIUM}
+        End Function
+
+        Public Function bieteAlleKabelverlegearten() As KabelVerlegeart()
+            Return New KabelVerlegeart() {KabelVerlegeart.AUFPUTZIMROHRODERKANAL, KabelVerlegeart.ERDVERLEGUNG}
+        End Function
+
+        Public Function bieteAlleSicherungstypen() As Sicherungstyp()
+            Return Sicherungstyp.getItems()
+        End Function
+
     End Module
 
 End Namespace
