@@ -288,6 +288,9 @@ Partial Public Class Projekt
 
 #Region "Werte der Projektdatei"
 
+    ''' <summary>Ob das Projekt seit dem Anlegen, Laden oder Speichern geändert wurde (ein neues gilt als ungeändert).</summary>
+    Public Property Geaendert As Boolean
+
     ''' <summary>Neigung und Ausrichtung des Dachs, wie ReadXml sie aus der Projektdatei liest.</summary>
     Public Property Dachneigung_Grad As Decimal
     Public Property Dachausrichtung_Grad As Decimal
@@ -319,6 +322,43 @@ Partial Public Class Projekt
     Public ReadOnly Property Schneelast_kN() As Decimal
         Get
             Return SchneelastAmBoden_Manuell
+        End Get
+    End Property
+
+#End Region
+
+#Region "Werte unter den Namen von Projekt.6"
+
+    ''' <summary>Der Leistungsfaktor (cos phi) und ob er gesetzt ist: m_Leistungsfaktor_CosPhi(_checked).</summary>
+    Private ReadOnly Property hasLeistungs_Faktor() As Boolean
+        Get
+            Return m_Leistungsfaktor_CosPhi_checked
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Leistungs_Faktor() As Decimal
+        Get
+            Return m_Leistungsfaktor_CosPhi
+        End Get
+    End Property
+
+    ''' <summary>Der Standort und die vom Anwender gesetzte Höhe (m_BenutzerHNN_m, ungesetzt -40000), aus denen getHNN_m die Höhe nimmt.</summary>
+    Private ReadOnly Property m_ortsangabe() As Galnelio.Standort.Standort
+        Get
+            Return m_Standort
+        End Get
+    End Property
+
+    Private ReadOnly Property m_HNN_m() As Decimal
+        Get
+            Return m_BenutzerHNN_m
+        End Get
+    End Property
+
+    ''' <summary>Die Programmversion, mit der die Projektdatei geschrieben wurde.</summary>
+    Private ReadOnly Property Projektdateiversion() As System.Version
+        Get
+            Return m_ProductVersion
         End Get
     End Property
 
