@@ -44,7 +44,7 @@ Partial Public Class Projekt
         m_Erzeugungsgang_Ausrichtung_Grad = 0
         m_Erzeugungsgang_Nennleistung_W = 0.0
         ' Stored as the enum member's name, not as its numeric value.
-        m_LastprofilTyp_Gewaehlt = ModAllgemein.LastgangTyp.Standardlastprofil.ToString
+        m_LastprofilTyp_Gewaehlt = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Standardlastprofil.ToString
         m_Lastprofil_StandardGewaehlt = String.Empty
         m_Lastprofil_Gesamtleistung_kWh = 0D
         m_Lastprofil_Eigenverbrauch = False

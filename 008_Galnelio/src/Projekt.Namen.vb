@@ -364,6 +364,28 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Lastprofil"
+
+    ''' <summary>Ob ein Lastprofil gewählt ist (Lastprofil_TypGewaehlt nicht leer).</summary>
+    Public ReadOnly Property avblLastprofile() As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(m_LastprofilTyp_Gewaehlt)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Art des gewählten Lastprofils als Name der Aufzählung, zum Vergleich mit der gefragten
+    ''' Art p_Typ; ohne gewähltes Profil der Name von LastgangTyp.Keiner.
+    ''' </summary>
+    Public Function ltpType(ByVal p_Typ As Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp) As String
+        If String.IsNullOrEmpty(m_LastprofilTyp_Gewaehlt) Then
+            Return Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Keiner.ToString()
+        End If
+        Return m_LastprofilTyp_Gewaehlt
+    End Function
+
+#End Region
+
 #Region "Preiskalkulation"
 
     ''' <summary>Der Zuschlag der Preiskalkulation in Prozent (Preiskalkulation_Aufschlag).</summary>

@@ -78,7 +78,7 @@ Partial Public Class UserVerbrauch
     Private Function getSelectedLastgang() As Lastprofil.Lastprofil_Data
         ' An imported curve returns the stored data. Otherwise a standard profile is looked up by
         ' profile and year.
-        If New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
+        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
             Return Me.m_Lastgang
         End If
         If Me.comboLastprofile.SelectedComboBoxItemLanguage Is Nothing Then
@@ -88,7 +88,7 @@ Partial Public Class UserVerbrauch
     End Function
 
     Private Function getSelectedProfil() As Lastprofil.Profil
-        If New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
+        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
             If Me.m_Lastgang Is Nothing OrElse Me.m_Lastgang.Info Is Nothing OrElse Me.m_Lastgang.Info.Profiltyp Is Nothing Then
                 Return 0
             End If
