@@ -45,7 +45,7 @@ Partial Class UserProjektdaten
     End Function
 
 
-    Private Sub schreibeWerteAufGui(ByVal p_Projekdaten As Kontakt.Projektdaten)
+    Private Sub schreibeWerteAufGui(ByVal p_Projekdaten As Galnelio.Kontakt.Projektdaten)
 
         ' With no project record the input fields are emptied.
         If p_Projekdaten Is Nothing Then
@@ -101,8 +101,8 @@ Partial Class UserProjektdaten
                 Me.txtDatumLetzteKontaktaufnahme.Text = p_Projekdaten.DatumLetzteKontaktaufnahme.ToShortDateString
                 Me.txtDatumLetzteKontaktaufnahme.ToolTipText = ""
             Else
-                Me.txtDatumLetzteKontaktaufnahme.Text = Sprache.getText("Text1")
-                Me.txtDatumLetzteKontaktaufnahme.ToolTipText = Sprache.getText("Text2")
+                Me.txtDatumLetzteKontaktaufnahme.Text = Galnelio.Sprache.Sprache.getText("Text1")
+                Me.txtDatumLetzteKontaktaufnahme.ToolTipText = Galnelio.Sprache.Sprache.getText("Text2")
             End If
 
             ' Same check for the acceptance date: a year of 1 means no date was recorded.
@@ -110,8 +110,8 @@ Partial Class UserProjektdaten
                 Me.txtDatumAbnahme.Text = p_Projekdaten.DatumAbnahme.ToShortDateString
                 Me.txtDatumLetzteKontaktaufnahme.ToolTipText = ""
             Else
-                Me.txtDatumAbnahme.Text = Sprache.getText("Text1")
-                Me.txtDatumLetzteKontaktaufnahme.ToolTipText = Sprache.getText("Text3")
+                Me.txtDatumAbnahme.Text = Galnelio.Sprache.Sprache.getText("Text1")
+                Me.txtDatumLetzteKontaktaufnahme.ToolTipText = Galnelio.Sprache.Sprache.getText("Text3")
             End If
 
             Me.cmbSprache.SelectedValue = p_Projekdaten.Sprache

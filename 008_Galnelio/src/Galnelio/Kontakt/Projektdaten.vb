@@ -455,5 +455,42 @@ Public Class Projektdaten : Inherits Kontakt
 	End Function
 #End Region
 
+	''' <summary>
+	''' Die Angaben der Projektdatenmaske zu Baustelle, Montageplanung, Kontaktaufnahme und
+	''' Abnahme (gehalten); Plz ist die Postleitzahl, Blitzschutz ist BlitzschutzVorhanden.
+	''' </summary>
+	Public Property Baustelle As String
+	Public Property Projektverantwortlicher As String
+	Public Property SpracheAngebot As String
+	Public Property Sprache As Object
+	Public Property MontageplanungVornameAnsprechpartner As String
+	Public Property MontageplanungNahmeAnsprechpartner As String
+	Public Property Breitengrad As String
+	Public Property Laengengrad As String
+	Public Property Bemerkung As String
+	Public Property Monteurstunden As Decimal
+	Public Property DatumErsteKontaktaufnahme As DateTime
+	Public Property DatumLetzteKontaktaufnahme As DateTime
+	Public Property DatumAbnahme As DateTime
+	Public Property BlitzschutzTyp2 As Boolean
+
+	Public Property Plz() As String
+		Get
+			Return Me.Postleitzahl
+		End Get
+		Set(ByVal value As String)
+			Me.Postleitzahl = value
+		End Set
+	End Property
+
+	Public Property Blitzschutz() As Boolean
+		Get
+			Return Me.BlitzschutzVorhanden
+		End Get
+		Set(ByVal value As Boolean)
+			Me.BlitzschutzVorhanden = value
+		End Set
+	End Property
+
 End Class
 End Namespace
