@@ -264,5 +264,13 @@ Namespace Galnelio.Kontakt
 
 
 
+        ''' <summary>Der Name des Ansprechpartners, wie die Projektdatenmaske ihn zeigt und setzt: sein Nachname.</summary>
+        <XmlIgnore()> _
+        Public ReadOnly Property Name() As String
+            Get
+                Return m_NachName
+            End Get
+        End Property
+
     End Class
 End Namespace
