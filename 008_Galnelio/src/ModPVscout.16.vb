@@ -496,6 +496,28 @@ Partial Public Module ModPVscout
         p_Zeichnung.RoofElemente.Dachflaeche = p_Dachflaeche
     End Sub
 
+    ''' <summary>
+    ''' Ob das Gestellsystem Module hochkant (längs) bzw. quer tragen kann, für die Dachkonstruktion
+    ''' des Dachs, auf dem es liegt (HochkantmontageMoeglich/QuermontageMoeglich); ohne System oder
+    ''' Dach nicht.
+    ''' </summary>
+    Private Function IstLaengsformatMoeglich(ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem, ByVal p_PVModul As Galnelio.Interface.Elektrik.IPVModul) As Boolean
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = GetGlobaleDachdaten()
+        If p_Gestellsystem Is Nothing OrElse dach Is Nothing Then Return False
+        Return p_Gestellsystem.HochkantmontageMoeglich(dach.DachKonstruktion)
+    End Function
+
+    Private Function IstQuerformatMoeglich(ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem, ByVal p_PVModul As Galnelio.Interface.Elektrik.IPVModul) As Boolean
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = GetGlobaleDachdaten()
+        If p_Gestellsystem Is Nothing OrElse dach Is Nothing Then Return False
+        Return p_Gestellsystem.QuermontageMoeglich(dach.DachKonstruktion)
+    End Function
+
+    ''' <summary>Die Art des Obrotor-Gestells (GsysArt).</summary>
+    Private Function GetObrotorTyp(ByVal p_System As PVscout.BaseGestellsystem.Obrotor) As Global.Obrotor.Typ.Gestellsystem
+        Return p_System.GsysArt
+    End Function
+
 #End Region
 
 End Module
