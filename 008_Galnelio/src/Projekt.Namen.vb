@@ -366,6 +366,30 @@ Partial Public Class Projekt
 
 #Region "Lastprofil"
 
+    ''' <summary>Die Art des gewählten Lastprofils (der Name eines LastgangTyp, Lastprofil_TypGewaehlt).</summary>
+    Public Property Lastgangtyp() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+        Set(value As String)
+            m_LastprofilTyp_Gewaehlt = value
+        End Set
+    End Property
+
+    Public Function getLastgangTyp() As String
+        Return m_LastprofilTyp_Gewaehlt
+    End Function
+
+    Public Sub setLastgangTyp(ByVal p_LastgangTyp As String)
+        m_LastprofilTyp_Gewaehlt = p_LastgangTyp
+    End Sub
+
+    Public ReadOnly Property Lastgang_Typ() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
     ''' <summary>Ob ein Lastprofil gewählt ist (Lastprofil_TypGewaehlt nicht leer).</summary>
     Public ReadOnly Property avblLastprofile() As Boolean
         Get
