@@ -410,6 +410,20 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Speicher"
+
+    ''' <summary>Der Filter der Speicherauswahl (FilterPVSpeicher).</summary>
+    Public Property PVSpeicherFilter() As Galnelio.PVGenerator.FilterPVSpeicher
+        Get
+            Return FilterPVSpeicher
+        End Get
+        Set(value As Galnelio.PVGenerator.FilterPVSpeicher)
+            FilterPVSpeicher = value
+        End Set
+    End Property
+
+#End Region
+
 #Region "Preiskalkulation"
 
     ''' <summary>Der Zuschlag der Preiskalkulation in Prozent (Preiskalkulation_Aufschlag).</summary>
