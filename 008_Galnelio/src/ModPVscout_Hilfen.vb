@@ -406,4 +406,15 @@ Partial Public Module ModPVscout
         Return Not DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).PhasenschieflastEingehalten(p_GrenzeSchieflast_W)
     End Function
 
+    ''' <summary>
+    ''' Reads an object of the given type back from its XML text (as the project keeps the load
+    ''' profile data); Nothing for empty text.
+    ''' </summary>
+    Private Function Deserialisieren(ByVal p_Typ As Type, ByVal p_XmlText As String) As Object
+        If String.IsNullOrEmpty(p_XmlText) Then Return Nothing
+        Using leser As New IO.StringReader(p_XmlText)
+            Return New System.Xml.Serialization.XmlSerializer(p_Typ).Deserialize(leser)
+        End Using
+    End Function
+
 End Module
