@@ -14,7 +14,7 @@ Partial Public Module ModPVscout
         Dim statusmessage As StatusMonitor.Message
         Dim statusobje As StatusMonitor.Objekt
 
-        olddata = getArtikel(p_Artikelnummer, p_ArtikelGruppe)
+        olddata = g_dlgMain_holeArtiklemitArtikelnummer(p_Artikelnummer, p_ArtikelGruppe)
 
         ' The list is created lazily because a reset leaves it as Nothing.
         If g_projekt.Stückliste Is Nothing Then
