@@ -37,7 +37,7 @@ Partial Public Module ModPVscout
 
 #Region "Wechselrichterauslegung"
 
-    Private m_neueKombis As Kombination.DataList
+    Private m_neueKombis As Galnelio.Auslegung.Kombination.DataList
 
     'Daten für Moduluedervarianzstatusmonitor
     Private m_ModulvarianzInitDach As List(Of DachInfo)
