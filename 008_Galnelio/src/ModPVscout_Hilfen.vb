@@ -417,4 +417,9 @@ Partial Public Module ModPVscout
         End Using
     End Function
 
+    ''' <summary>The worker the design runs on (set through AuslegungsBackgroundWorkerSetzen); Nothing until one is set.</summary>
+    Private Function getAuslegungsBackgroundWorker() As System.ComponentModel.BackgroundWorker
+        Return m_auslegungsBackgroundWorker
+    End Function
+
 End Module
