@@ -64,10 +64,10 @@ Partial Public Module ModPVscout
 			Dachname = GetDachNameGekuerzt(Dachname, False)
 
 			DachmenuItem.Text = Dachname
-			DachmenuItem.Tag = dach.DachID
+			DachmenuItem.Tag = dach.ID
 			' Tag holds the roof number as Integer, and Name holds the same number as text, so an
 			' item can be found by key.
-			DachmenuItem.Name = CStr(dach.DachID)
+			DachmenuItem.Name = CStr(dach.ID)
 
 			getFrmMain().mnuLayoutDaecher.DropDownItems.Add(DachmenuItem)
 		Next
@@ -137,7 +137,7 @@ Partial Public Module ModPVscout
 		' they change together.
 		Monitor.Enter(sender)
 		g_projekt.Daecher.SetAktuellesDach(DirectCast(dach, Dachzeichnung))
-		SetDachTabelle(DirectCast(dach, Dachzeichnung).DachID)
+		SetDachTabelle(DirectCast(dach, Dachzeichnung).ID)
 		Monitor.Exit(sender)
 	End Sub
 
@@ -160,7 +160,7 @@ Partial Public Module ModPVscout
 		Next
 
 		For Each _dach As Dachzeichnung In getDaecher()
-			If _dach.DachID = p_Name Then
+			If _dach.ID = p_Name Then
 				Return _dach
 			End If
 		Next
