@@ -499,6 +499,68 @@ Partial Public Class FrmMain
         Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, func)
     End Sub
 
+    ''' <summary>Der Inhaltsbereich (sein Name wird gelesen und gesetzt).</summary>
+    Public ReadOnly Property UserMainFrameContainer As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Öffnet p_url im Standardbrowser.</summary>
+    Private Sub openURLInDefaultBrowser(ByVal p_url As String)
+        System.Diagnostics.Process.Start(p_url)
+    End Sub
+
+    ''' <summary>Zeigt eine Meldung im Statusmonitor (über EventHandling, wie die Masken es tun).</summary>
+    Public Sub addMessage(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_obj)
+    End Sub
+
+    ''' <summary>Nimmt eine Meldung aus dem Statusmonitor.</summary>
+    Public Sub removeMessage(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_obj)
+    End Sub
+
+    ''' <summary>Die Auslegung rechnet (True) oder ist fertig (False); solange sie rechnet, zeigt das Fenster den Wartecursor.</summary>
+    Public Sub setAuslegungAktiv(ByVal p_aktiv As Boolean)
+        If p_aktiv Then
+            Me.startWartecursor()
+        Else
+            Me.stopWartecursor()
+        End If
+    End Sub
+
+    ''' <summary>Die Auslegung ist fertig.</summary>
+    Public Sub doneAuslegung()
+        Me.setAuslegungAktiv(False)
+    End Sub
+
+    ''' <summary>Schreibt p_text in die Statusleiste.</summary>
+    Public Sub setzeStatusText(ByVal p_text As String)
+        Me.lblStatus.Text = p_text
+    End Sub
+
+    ''' <summary>Schreibt p_text in die Statusleiste; mit p_sofort wird sie gleich neu gezeichnet.</summary>
+    Public Sub setStatusBarText(ByVal p_text As String, ByVal p_sofort As Boolean)
+        Me.lblStatus.Text = p_text
+        If p_sofort Then
+            Me.statusBarSI.Refresh()
+        End If
+    End Sub
+
+    Public Sub setzeStatusLeiste(ByVal p_text As String, ByVal p_sofort As Boolean)
+        Me.setStatusBarText(p_text, p_sofort)
+    End Sub
+
+    ''' <summary>
+    ''' Die Dialoge der Datenbanken (Angebotsdaten, PV-Module, Speicher, Modulverteiler), die
+    ''' ModPVscout an das Hauptfenster hängt, damit es sie öffnet.
+    ''' </summary>
+    Public Event Angebotsdaten(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Event Datenbank_Eigenschaften_Aendern_PVModule(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Event Datenbank_Eigenschaften_Aendern_Akku(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Event Datenbank_Eigenschaften_Aendern_Modulverteiler(ByVal sender As Object, ByVal e As System.EventArgs)
+
 #End Region
 
 End Class
