@@ -11,7 +11,7 @@ Partial Module GestellsystemFunktionen
     ''' Sets a fixing point at every crossing of a rail with a structure member: for vertical members
     ''' (rafters, raised seams) on horizontal rails, for horizontal members (purlins) on vertical
     ''' rails. The point sits on the member's centre line (its left or top edge plus half of
-    ''' p_BreiteDK_cm) and on the rail's centre line; members that do not reach the rail give none.
+    ''' p_BreiteDK_cm) and on the rail's centre line, where that line crosses the rail's span.
     ''' The points are added unselected; the callers select them afterwards.
     ''' Example: rail from x 100 to 500 at y 200 (4 cm high), rafter at left 160, 8 cm wide, from y 0
     ''' to 900: a point centred at (164, 202), i.e. its corner at (159, 197).
@@ -25,8 +25,6 @@ Partial Module GestellsystemFunktionen
         Dim dach As Galnelio.Dachzeichnung.RoofElemente = DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente)
         For Each schiene As Galnelio.Dachzeichnung.Controls.Rail In Schienen
             For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DachKonstruktionen
-                Dim dkOben_cm As Double = CDbl(dk.top_cm(True))
-                Dim dkUnten_cm As Double = dkOben_cm + dk.DachkonstruktionsSize_cm.Height
                 Dim x_cm As Double
                 Dim y_cm As Double
                 If DachKonstruktionenAusrichtungVertikal Then
@@ -34,13 +32,11 @@ Partial Module GestellsystemFunktionen
                     x_cm = CDbl(dk.left_cm) + BreiteDK_cm / 2
                     y_cm = (schiene.Top_cm + schiene.Bottom_cm) / 2
                     If x_cm < schiene.Left_cm OrElse x_cm > schiene.Right_cm Then Continue For
-                    If y_cm < dkOben_cm OrElse y_cm > dkUnten_cm Then Continue For
                 Else
                     If schiene.istHorizontal() Then Continue For
                     x_cm = (schiene.Left_cm + schiene.Right_cm) / 2
-                    y_cm = dkOben_cm + BreiteDK_cm / 2
+                    y_cm = CDbl(dk.top_cm(True)) + BreiteDK_cm / 2
                     If y_cm < schiene.Top_cm OrElse y_cm > schiene.Bottom_cm Then Continue For
-                    If x_cm < CDbl(dk.left_cm) OrElse x_cm > CDbl(dk.right_cm) Then Continue For
                 End If
                 Dim punkt As New Galnelio.Dachzeichnung.Controls.RafterPoint(New PointF(CSng(x_cm - c_BefestigungspunktGroesse_cm / 2), CSng(y_cm - c_BefestigungspunktGroesse_cm / 2)),
                                              dach.GetFactor(), dach, -1, c_BefestigungspunktGroesse_cm)
@@ -229,7 +225,7 @@ Partial Module GestellsystemFunktionen
         Dim linien As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
 
         If schienenrichtung_quer Then
-            For Each eintrag In ModulReihenVonOben
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulReihe)) In ModulReihenVonOben
                 For Each reihe As Galnelio.Dachzeichnung.Controls.ModulReihe In eintrag.Value
                     Dim laenge_mm As Double = reihe.Laenge_mm + zugabe_mm
                     Dim links_mm As Double = (reihe.X_Links_mm + reihe.X_Rechts_mm) / 2 - laenge_mm / 2
@@ -239,7 +235,7 @@ Partial Module GestellsystemFunktionen
                 Next
             Next
         Else
-            For Each eintrag In ModulSpaltenVonLinks
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte)) In ModulSpaltenVonLinks
                 For Each spalte As Galnelio.Dachzeichnung.Controls.ModulSpalte In eintrag.Value
                     Dim laenge_mm As Double = spalte.Laenge_mm + zugabe_mm
                     Dim oben_mm As Double = (spalte.Y_Oben_mm + spalte.Y_Unten_mm) / 2 - laenge_mm / 2
@@ -251,7 +247,7 @@ Partial Module GestellsystemFunktionen
         End If
 
         Dim breite_cm As Single = Convert.ToSingle(Schienenbreite_m * 100)
-        For Each linie In linien
+        For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In linien
             For Each abschnitt As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
                 Dim position As PointF
                 Dim groesse As SizeF
@@ -380,6 +376,53 @@ Partial Module GestellsystemFunktionen
                 BefestigungsPunkte.Add(punkt)
             Next
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets the base rails on the structure members under the module field at a prescribed spacing
+    ''' (every so many members, given as p_Abstand_m): from the members in DkUnter, ordered across
+    ''' the field, the first is taken and then each one lying at least p_Abstand_m (less 1 cm for
+    ''' drawing tolerance) past the last one taken. The rails run as in setzeGrundSchienenParalellZurDk.
+    ''' Example: rafter centres 0, 80, 160, 240, 320 cm, every second one (1.6 m): rails on 0, 160, 320.
+    ''' </summary>
+    Public Sub setzeGrundSchienenParalellZurDkNachVorgabe(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                                          ByVal PvModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul),
+                                                          ByVal DkUnter As List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion),
+                                                          ByVal MaximaleBreite_m As Double,
+                                                          ByVal MaximaleHoehe_m As Double,
+                                                          ByVal p_Abstand_m As Double,
+                                                          ByVal p_Schienenbreite_m As Double,
+                                                          ByVal BreiteDK_cm As Double,
+                                                          ByVal Skalierungsfaktor As Single,
+                                                          ByVal RoofElemente As Object,
+                                                          ByVal DachKonstruktionenAusrichtungVertikal As Boolean)
+        If PvModule Is Nothing OrElse PvModule.Count = 0 OrElse DkUnter Is Nothing OrElse DkUnter.Count = 0 Then Return
+
+        Dim mitten As New List(Of Double)
+        For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+            Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+            If Not mitten.Contains(mitte_cm) Then mitten.Add(mitte_cm)
+        Next
+        mitten.Sort()
+
+        Dim gewaehlt As New List(Of Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+        Dim letzte_cm As Double = mitten(0)
+        For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+            Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+            If mitte_cm = mitten(0) Then gewaehlt.Add(dk) : Exit For
+        Next
+        For i As Integer = 1 To mitten.Count - 1
+            If mitten(i) - letzte_cm >= p_Abstand_m * 100 - 1 Then
+                letzte_cm = mitten(i)
+                For Each dk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion In DkUnter
+                    Dim mitte_cm As Double = If(DachKonstruktionenAusrichtungVertikal, CDbl(dk.left_cm), CDbl(dk.top_cm(True))) + BreiteDK_cm / 2
+                    If mitte_cm = mitten(i) Then gewaehlt.Add(dk) : Exit For
+                Next
+            End If
+        Next
+
+        ' Each member taken gets its rail; no further member is skipped (spacing 0).
+        setzeGrundSchienenParalellZurDk(Schienen, PvModule, gewaehlt, MaximaleBreite_m, MaximaleHoehe_m, 0, p_Schienenbreite_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, 0)
     End Sub
 
 End Module

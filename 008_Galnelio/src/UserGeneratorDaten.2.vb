@@ -60,7 +60,7 @@ Partial Public Class UserGeneratorDaten
     ''' Builds a roof drawing from the current entries only to check its size. The result is not
     ''' kept.
     ''' </summary>
-    Public Function allowToNavigate() As Boolean Implements Galnelio.Controls.IStatus.allowToNavigate
+    Public Function allowToNavigate() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.allowToNavigate
 
         Dim dachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
 
@@ -73,29 +73,29 @@ Partial Public Class UserGeneratorDaten
         ' Each thickness is stored in thousandths and truncated, for example 0.75 becomes 750 and
         ' 0.0015 becomes 1. A failed read leaves 0.
         Try
-            blechdickeS = Math.Truncate((KantenDDW_Blechdicke_Stirn1000.nf * 1000))
+            blechdickeS = System.Math.Truncate((KantenDDW_Blechdicke_Stirn1000.nf * 1000))
         Catch ex As Exception
         End Try
 
         Try
-            blechdickeR = Math.Truncate((KantenDDW_Blechdicke_Rinne1000.nf * 1000))
+            blechdickeR = System.Math.Truncate((KantenDDW_Blechdicke_Rinne1000.nf * 1000))
         Catch ex As Exception
         End Try
 
         ' Blech, Giebel and Traufe are read only when getVal accepts the dropdown; otherwise they
         ' stay 0.
         Try
-            If getVal(blechDropdown) Then blechdickeW = Math.Truncate(blechDropdown.nf * 1000)
+            If getVal(blechDropdown) Then blechdickeW = System.Math.Truncate(blechDropdown.nf * 1000)
         Catch ex As Exception
         End Try
 
         Try
-            If getVal(Me.kantenDropdownGiebelActive) Then blechdickeG = Math.Truncate(kantenDropdownGiebelActive.nf * 1000)
+            If getVal(Me.kantenDropdownGiebelActive) Then blechdickeG = System.Math.Truncate(kantenDropdownGiebelActive.nf * 1000)
         Catch ex As Exception
         End Try
 
         Try
-            If getVal(Me.kantenDropdownTraufeActive) Then blechdickeT = Math.Truncate(kantenDropdownTraufeActive.nf * 1000)
+            If getVal(Me.kantenDropdownTraufeActive) Then blechdickeT = System.Math.Truncate(kantenDropdownTraufeActive.nf * 1000)
         Catch ex As Exception
         End Try
 
@@ -156,7 +156,7 @@ Partial Public Class UserGeneratorDaten
         Return True
     End Function
 
-    Public Function getDescription() As Message Implements Galnelio.Controls.IStatus.getDescription
+    Public Function getDescription() As Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
         Return Message.DESCGENERATORDATEN
     End Function
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
