@@ -561,6 +561,16 @@ Partial Public Class FrmMain
     Public Event Datenbank_Eigenschaften_Aendern_Akku(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Event Datenbank_Eigenschaften_Aendern_Modulverteiler(ByVal sender As Object, ByVal e As System.EventArgs)
 
+    ''' <summary>Die Modulauswahl lässt ihre Liste füllen, wie schreibeWerte.</summary>
+    Public Sub duplicateSelektor(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As UserAuswahlModul.schreibeWerte)
+        Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, func)
+    End Sub
+
+    ''' <summary>Die Modulauswahl lässt ihr PV-Modul markieren, wie selektierePVModul.</summary>
+    Public Sub duplicateSelektor(ByVal sender As Object, ByVal func As UserAuswahlModul.selektierePVModul)
+        Me.userAuswahlModultyp_SelektierePVModulAufGui(sender, func)
+    End Sub
+
 #End Region
 
 End Class

@@ -20,6 +20,16 @@ Namespace Galnelio.Controls.Navigation
             End Get
         End Property
 
+        ''' <summary>Zeigt eine Warnung im Statusmonitor, wie StatusMonitor.EventHandling.setStatusMonitorSub.</summary>
+        Public Sub zeigeWarning(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_obj)
+        End Sub
+
+        ''' <summary>Nimmt eine Warnung aus dem Statusmonitor, wie StatusMonitor.EventHandling.resetStatusMonitorSub.</summary>
+        Public Sub entferneWarning(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_obj)
+        End Sub
+
     End Class
 
 End Namespace
