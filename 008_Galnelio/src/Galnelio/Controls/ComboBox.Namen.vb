@@ -12,6 +12,18 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+
+        ''' <summary>Der gewählte Eintrag; setzen wählt den Eintrag, der dem Wert gleicht.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As Object
+            Get
+                Return Me.SelectedItem
+            End Get
+            Set(ByVal value As Object)
+                Me.SelectedItem = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

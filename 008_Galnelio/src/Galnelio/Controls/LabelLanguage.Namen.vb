@@ -49,6 +49,15 @@ Namespace Galnelio.Controls
             m_ToolTip.SetToolTip(Me, p_text)
         End Sub
 
+
+        ''' <summary>Der Wert, den die Beschriftung zeigt (ihr Text; gerechnet wird mit ihm als Zahl).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public ReadOnly Property nf As String
+            Get
+                Return Me.Text
+            End Get
+        End Property
+
     End Class
 
 End Namespace
