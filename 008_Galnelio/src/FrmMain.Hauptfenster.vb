@@ -433,11 +433,14 @@ Partial Public Class FrmMain
         End Get
     End Property
 
-    ''' <summary>Die Positionseingabe im Eigenschaftenbereich, wie Main_Fenster.</summary>
-    Public ReadOnly Property PVObjektPosition As Galnelio.Controls.PVObjektPosition
+    ''' <summary>Die Positionseingabe im Eigenschaftenbereich, wie Main_Fenster (eine neue ersetzt sie).</summary>
+    Public Property PVObjektPosition As Galnelio.Controls.PVObjektPosition
         Get
             Return Me.toolPvObjekt
         End Get
+        Set(ByVal value As Galnelio.Controls.PVObjektPosition)
+            Me.toolPvObjekt = value
+        End Set
     End Property
 
     ''' <summary>Das Menü der Dächer (Dachauswahl), in das die Dächer des Projekts eingetragen werden.</summary>
