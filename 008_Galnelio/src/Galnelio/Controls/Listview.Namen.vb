@@ -93,6 +93,23 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property SortColumn As Integer
 
+
+        ''' <summary>Das eingebettete Steuerelement dieses Namens, wie GetEmbeddedControl.</summary>
+        Public Function getContainingEmbeddedControl(ByVal p_name As String) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_name)
+        End Function
+
+        ''' <summary>Der Eintrag der Liste, in den p_ctrl eingebettet ist (nach seinem Namen).</summary>
+        Public Function EmbeddedControls(ByVal p_ctrl As System.Windows.Forms.Control) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_ctrl.Name)
+        End Function
+
+
+        ''' <summary>Entfernt alle eingebetteten Steuerelemente, wie RemoveAllEmbeddedControls.</summary>
+        Public Sub ClearEmbeddedControls()
+            Me.RemoveAllEmbeddedControls()
+        End Sub
+
     End Class
 
 End Namespace

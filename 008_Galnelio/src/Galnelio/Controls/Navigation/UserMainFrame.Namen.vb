@@ -30,6 +30,11 @@ Namespace Galnelio.Controls.Navigation
             Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_obj)
         End Sub
 
+        ''' <summary>Die Maske, die im Inhaltsbereich gerade gezeigt wird (die Aufrufer prüfen, ob es die Dachzeichnung ist).</summary>
+        Public Function getActiveUserDachZeichnung() As Object
+            Return Me.SelectedElement
+        End Function
+
     End Class
 
 End Namespace
