@@ -369,6 +369,16 @@ Namespace Galnelio.Controls
             Me.Value = p_value
         End Sub
 
+
+        ''' <summary>Der eingegebene Wert als Zahl (ein leeres oder nicht lesbares Feld gilt als 0).</summary>
+        Public Function getValue() As Decimal
+            Dim wert As Decimal
+            If Decimal.TryParse(Me.Value, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, wert) Then
+                Return wert
+            End If
+            Return 0D
+        End Function
+
     End Class
 
 End Namespace
