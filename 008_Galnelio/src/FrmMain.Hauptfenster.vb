@@ -574,6 +574,18 @@ Partial Public Class FrmMain
         Me.userAuswahlModultyp_SelektierePVModulAufGui(sender, func)
     End Sub
 
+    ''' <summary>Wie das Hauptfenster aussieht (Menuefarbe: die Farbe der Menüleiste).</summary>
+    Public Class DarstellungHauptfenster
+        Public Property Menuefarbe As System.Drawing.Color
+    End Class
+
+    ''' <summary>Das Aussehen des Fensters, wie die Menüleiste es gerade hat.</summary>
+    Public ReadOnly Property Darstellung As DarstellungHauptfenster
+        Get
+            Return New DarstellungHauptfenster With {.Menuefarbe = Me.menuBarMI.BackColor}
+        End Get
+    End Property
+
 #End Region
 
 End Class
