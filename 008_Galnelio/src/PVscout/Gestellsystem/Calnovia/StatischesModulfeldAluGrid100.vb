@@ -11,6 +11,11 @@ Namespace PVscout.Gestellsystem.Calnovia
     Public Class StatischesModulfeldAluGrid100
         Inherits StatischesModulfeld
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+
         Public Property Schienen As List(Of Controls.Rail)
             Get
                 ' The list is created on first access, so a setter call with Nothing is followed
@@ -296,7 +301,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         ''' teilt die liste aller pv_generator-einheiten in zusammenhängende mehrheiten auf
         ''' und liefert je zusammenhängendem feld ein statisches modulfeld zurück.
         ''' </summary>
-        Private Shared Function erzeugeZusammenGefassteModulFelder(pvGeneratorEinheiten As ICollection(Of GeneratorEinheitAluGrid100Control),
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(pvGeneratorEinheiten As ICollection(Of GeneratorEinheitAluGrid100Control),
                                                             p_AbstandHorizontal_mm As Double,
                                                             p_AbstandVertikal_mm As Double,
                                                             ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
