@@ -309,5 +309,17 @@ Partial Public Class UserAuslegungItem
         End Get
     End Property
 
+    Protected ReadOnly Property pnlDCF As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe1
+        End Get
+    End Property
+
+    Protected ReadOnly Property pnlYStecker As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe4
+        End Get
+    End Property
+
 End Class
 End Namespace

@@ -12,6 +12,20 @@ Namespace Galnelio.Auslegung.Anschlussklemme
         Public Property InterneVerschaltungsIndex As Integer
         Public Property MPPT As Integer
         Public Property PVModul As Object
+
+        ''' <summary>Das Modul der Klemme unter dem Namen, unter dem die Auslegungszeile es liest.</summary>
+        Public ReadOnly Property Modul As Object
+            Get
+                Return PVModul
+            End Get
+        End Property
+
+        ''' <summary>Das Element an der Klemme (das Modul), wie der Tooltip des Generators es liest.</summary>
+        Public ReadOnly Property Element As Object
+            Get
+                Return PVModul
+            End Get
+        End Property
     End Class
 
 End Namespace
