@@ -84,7 +84,7 @@ Partial Public Class TritonSuedAufstaenderung
 
     Private Sub setzeModulSicherung()
         ' Uses this field's own rows, sizes and drawing, and appends to its Schienen list.
-        setzeModulSicherung(Schienen, ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.HorizontalAbstand_m, RoofElemente, SkalierungsFaktor)
+        setzeModulSicherung(Schienen, ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.HorizontalAbstand_m(ModulausrichtungHochkant), RoofElemente, SkalierungsFaktor)
     End Sub ' setzeModulSicherung
 
 

@@ -158,7 +158,7 @@ Partial Public Class Zweilagig
                 Dim missbrauch = DK
 
                 Dim streckenVertikal As New List(Of Strecke)
-                Dim modulePlusOffsetInZeileGruppe As List(Of PVModul) = PvModule.FindAll(Function(pv) (pv.bottomInCM > (missbrauch.topInCM) AndAlso pv.topInCM < (missbrauch.topInCM)))
+                Dim modulePlusOffsetInZeileGruppe As List(Of PVModul) = PvModule.FindAll(Function(pv) (pv.Bottom_cm > (missbrauch.topInCM) AndAlso pv.Top_cm < (missbrauch.topInCM)))
                 Dim streckeOffsetGesamt As New List(Of Strecke)
                 ' The key comes from top_cm(True), while modules are matched against topInCM. The
                 ' rail position can therefore differ from the matching line.
