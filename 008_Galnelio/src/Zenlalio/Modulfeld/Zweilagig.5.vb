@@ -81,7 +81,7 @@ Namespace Zenlalio.Modulfeld
 
                     Dim ModuleIncludingDK As List(Of PVModul) = PvModule.FindAll(Function(p) _
                                                                                      p.Left_cm <= Grundtraeger_pos_x +
-                                                                                         breite_dk_cm AndAlso p.Right_cm >=
+                                                                                         BreiteDachkonstruktion_m * 100 AndAlso p.Right_cm >=
                                                                                          Grundtraeger_pos_x)
                     ' A position that no module covers gets no dictionary entry and no rail, so
                     ' fewer rails than the computed count can result.
@@ -239,7 +239,7 @@ Namespace Zenlalio.Modulfeld
                     Dim ModuleIncludingDK As List(Of PVModul) = PvModule.FindAll(Function(p) _
                                                                                      p.Top_cm <=
                                                                                          Grundtraeare_sortiert +
-                                                                                         breite_dk_cm AndAlso p.Bottom_cm >=
+                                                                                         BreiteDachkonstruktion_m * 100 AndAlso p.Bottom_cm >=
                                                                                          Grundtraeare_sortiert)
                     ModuleIncludingDK.Clear()
                     ' A module belongs to this rail when its bottom is at or below the line and
