@@ -14,7 +14,7 @@ Namespace Obrotor.Artikel
 
     <System.Diagnostics.DebuggerDisplay("{KlemmenArt.toString()} aus {KlemmSystem.toString()} für {RahmenArt.toString()} von {MinModulDicke_mm} bis {MaxModulDicke_mm} mm Rahmen")> _
     Public Class Klemme
-        Inherits Galnelio.Artikel.Artikel
+        Inherits Artikel
 
         Private m_MinModulDicke_mm As Decimal
         Private m_MaxModulDicke_mm As Decimal

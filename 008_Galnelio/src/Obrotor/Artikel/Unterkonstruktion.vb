@@ -3,7 +3,7 @@ Imports System.Xml
 Namespace Obrotor.Artikel
 
 	Public Class Unterkonstruktion
-		Inherits Galnelio.Artikel.Artikel
+		Inherits Artikel
 #Region "Konstanten"
         Public Const c_ARTNR_ProfilverbinderP1 = "GPV-02-0003-15"       'Obrotorähnlicher Profilverbinder
         Public Const c_ARTNR_ProfilverbinderP2 = "GPV-02-0003-17"       'Obrotorähnlicher Profilverbinder

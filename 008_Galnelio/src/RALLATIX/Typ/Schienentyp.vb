@@ -151,7 +151,7 @@ Partial Public Class Schienentyp
     ''' <summary>
     ''' Statikwerte für die Schiene
     ''' </summary>
-    Public Property StatikWerteTabelle(ByVal p_ist1zu100 As Boolean) As StatikWerteTabelle
+    Default Public Property StatikWerteTabelle(ByVal p_ist1zu100 As Boolean) As StatikWerteTabelle
         Get
             ' The table is loaded only while the cache is missing or empty. Once it holds values,
             ' later calls return it whatever p_ist1zu100 is, so the first access decides between
