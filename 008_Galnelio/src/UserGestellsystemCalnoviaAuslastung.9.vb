@@ -38,10 +38,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
     ''' Updates the panels, profile lists, options, hint and pictures for the chosen fixing. The
     ''' profile lists are only changed when the SingleFix system is selected.
     ''' </summary>
-    Private Sub ZusaetzlicheAufgabeBfmChanged(ByVal p_gewaehltesBfm As Haken)
+    Private Sub ZusaetzlicheAufgabeBfmChanged(ByVal p_gewaehltesBfm As Calnovia.Artikel.Haken)
 
         Dim dachzeichnungsDaten As DatenDachzeichnung
-        Dim gewaehltesBfm As Haken
+        Dim gewaehltesBfm As Calnovia.Artikel.Haken
 
         dachzeichnungsDaten = CType(getDatenDachzeichnung(), DatenDachzeichnung)
 
@@ -134,8 +134,8 @@ ProfilAuswahlZuruecksetzen:
             Me.chkVerstaerkung.Enabled = False
         ElseIf Me.BefestigungsmittelAufgabe.Enabled Then
             ' If no Haken is selected, the reinforcement checkbox keeps its current state.
-            If Me.BefestigungsmittelAufgabe.SelectedItem IsNot Nothing AndAlso TypeOf Me.BefestigungsmittelAufgabe.SelectedItem Is Haken Then
-                gewaehltesBfm = CType(Me.BefestigungsmittelAufgabe.SelectedItem, Haken)
+            If Me.BefestigungsmittelAufgabe.SelectedItem IsNot Nothing AndAlso TypeOf Me.BefestigungsmittelAufgabe.SelectedItem Is Calnovia.Artikel.Haken Then
+                gewaehltesBfm = CType(Me.BefestigungsmittelAufgabe.SelectedItem, Calnovia.Artikel.Haken)
                 If Not gewaehltesBfm.IstVerstaerkbar Then
                     Me.chkVerstaerkung.Checked = False
                     Me.chkVerstaerkung.Enabled = False
@@ -153,7 +153,7 @@ ProfilAuswahlZuruecksetzen:
 
     ''' <param name="p_gewaehltesBfm">Gewählter Haken</param>
     ''' <returns>True wenn wir in die schräge Ausrichtung kommen!</returns>
-    Public Function DachKonstruktionenAusrichtungVertikal(ByVal p_gewaehltesBfm As Haken) As Boolean
+    Public Function DachKonstruktionenAusrichtungVertikal(ByVal p_gewaehltesBfm As Calnovia.Artikel.Haken) As Boolean
 
         Dim dachzeichnungsDaten As DatenDachzeichnung
         Dim index As Integer
@@ -185,7 +185,7 @@ ProfilAuswahlZuruecksetzen:
     ''' </summary>
     ''' <param name="p_gewaehltesBfm">Gewählter Hacken</param>
     ''' <returns>True wenn die befestigung auf dem Dach statt findet</returns>
-    Public Function istBefestiungAufDachEindeckung(ByVal p_gewaehltesBfm As Haken) As Boolean
+    Public Function istBefestiungAufDachEindeckung(ByVal p_gewaehltesBfm As Calnovia.Artikel.Haken) As Boolean
         ' True only for SingleFix and DoppelKopf fixings.
         If (SystemIstCalnoviaSingleFix(p_gewaehltesBfm) OrElse SystemIstCalnoviaDoppelKopf(p_gewaehltesBfm)) Then
             Return True
@@ -263,7 +263,7 @@ ProfilAuswahlZuruecksetzen:
         Me.BefestigungsmittelAufgabe.SelectedItem = e.Item.Tag
 
         ' Den Selektierten Hacken ins UserControl übertragen
-        Me.ZusaetzlicheAufgabeBfmChanged(CType(e.Item.Tag, Haken))
+        Me.ZusaetzlicheAufgabeBfmChanged(CType(e.Item.Tag, Calnovia.Artikel.Haken))
 
         ' Anzeige in der ListView updaten
         For Each lvi As ListViewItem In Me.lvAuslastungBFM.Items
