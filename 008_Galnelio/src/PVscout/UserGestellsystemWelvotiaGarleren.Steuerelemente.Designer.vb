@@ -7,6 +7,8 @@ Partial Class UserGestellsystemWelvotiaGarleren
     Friend WithEvents cbOberflaeche As New Galnelio.Controls.ComboBox
     Friend WithEvents cbVerblechung As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbVerblechungSeitlich As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents coTraufschuerze As New Galnelio.Controls.ComboBox
+    Friend WithEvents coTraufSchuerzenZuschnitten As New Galnelio.Controls.ComboBox
     Friend WithEvents lbBefestigung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lbGarlerenHinweis As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lbVerblechung As New Galnelio.Controls.LabelLanguage
