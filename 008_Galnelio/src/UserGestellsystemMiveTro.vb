@@ -65,8 +65,8 @@ Partial Public Class UserGestellsystemMiveTro
         Dim l_SonderbefestigungUndZiegelEntfernen As Boolean = True
         ' Both rail types come from the same lookup, and no GUI choice changes them in this
         ' method.
-        Dim l_SchienenTyp As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getSchienentypMiveTro(""), MiveTro.Typ.Schienentyp)
-        Dim l_SchienenTypZweiteLage As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getSchienentypMiveTro(""), MiveTro.Typ.Schienentyp)
+        Dim l_SchienenTyp As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getDatabase_MiveTroSchienentyp(""), MiveTro.Typ.Schienentyp)
+        Dim l_SchienenTypZweiteLage As MiveTro.Typ.Schienentyp = CType(ModDatenbankMiveTro.getDatabase_MiveTroSchienentyp(""), MiveTro.Typ.Schienentyp)
         Dim l_Belegung As Integer = 1
         Dim l_Ausrichtung As Integer = 0
         Dim l_Anstellwinkel As Integer = 15

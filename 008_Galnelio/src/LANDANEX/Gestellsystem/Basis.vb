@@ -601,7 +601,7 @@ Namespace LANDANEX.Gestellsystem
                 Select Case p_aktuellerSchienentyp
                     Case GetDatabase_Schienentyp("Obrotor Sunny Way")
                         'zuerst die Grundschiene auswählen zugehörig zum Schienentyp
-                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.bfl(p_aktuellerSchienentyp)
+                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.ErzeugeSchienenMitGleichemTypFromDatabase(p_aktuellerSchienentyp)
 
                         Dim laengeGesammt As Decimal = 0
                         Dim aktuelleGrundschiene As LANDANEX.Artikel.Schiene = LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchiene("SPSW_T104A")
@@ -647,7 +647,7 @@ Namespace LANDANEX.Gestellsystem
 
                     Case GetDatabase_Schienentyp("Obrotor Sunny Way Pro")
 
-                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.bfl(p_aktuellerSchienentyp)
+                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.ErzeugeSchienenMitGleichemTypFromDatabase(p_aktuellerSchienentyp)
 
                         For Each dzi As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim laenge_m As Decimal = CDec(dzi.Verpackungseinheit / 1000)
@@ -685,7 +685,7 @@ Namespace LANDANEX.Gestellsystem
                         End If
 
                     Case GetDatabase_Schienentyp("Obrotor Quadra")
-                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.bfl(p_aktuellerSchienentyp)
+                        Dim schienenListe As List(Of LANDANEX.Artikel.Schiene) = LANDANEX.Datenbank.ModDatenbank.ErzeugeSchienenMitGleichemTypFromDatabase(p_aktuellerSchienentyp)
 
                         For Each dzi As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim laenge_m As Decimal = CDec(dzi.Verpackungseinheit / 1000)

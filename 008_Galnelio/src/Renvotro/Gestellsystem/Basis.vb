@@ -711,7 +711,7 @@ Namespace Renvotro.Gestellsystem
                 ' A rail type that matches no case adds neither bars nor an Unterkonstruktion.
                 Select Case p_aktuellerSchienentyp
                     Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162762)) ' SBS 1-lagig
-                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
+                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.GetDatabaseSchienenVomTyp(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             ' Verpackungseinheit is divided by 1000. For example, 12200 gives
                             ' 12.2, which is Ceiling(12.2 / 6.1) = 2 bars, and 6100 gives exactly
@@ -741,7 +741,7 @@ Namespace Renvotro.Gestellsystem
                         Next
                         l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
                     Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480406)) ' SBS Z-Lagig
-                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
+                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.GetDatabaseSchienenVomTyp(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim l_AnzahlMeterProStange As Decimal = l_Schienenposten.Verpackungseinheit / 1000
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
@@ -763,7 +763,7 @@ Namespace Renvotro.Gestellsystem
                         Next
                         l_UnterkonstruktionAllg = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(485050)
                     Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(162802)) ' SBS Querschiene
-                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
+                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.GetDatabaseSchienenVomTyp(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim l_AnzahlMeterProStange As Decimal = l_Schienenposten.Verpackungseinheit / 1000
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
@@ -789,7 +789,7 @@ Namespace Renvotro.Gestellsystem
                     Case Datenbank.ModDatenbank.GetDatabase_Schienentyp(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(480446)) ' Chronos Schiene
                         l_AnzahlBohrungenProUnterkonstruktion = 0
 
-                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.bfo(p_aktuellerSchienentyp)
+                        l_ListeGeeigneteSchienenTyp = Datenbank.ModDatenbank.GetDatabaseSchienenVomTyp(p_aktuellerSchienentyp)
                         For Each l_Schienenposten As Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem In p_Schienen
                             Dim l_AnzahlMeterProStange As Decimal = l_Schienenposten.Verpackungseinheit / 1000
                             If Not l_ListeGeeigneteSchienenTyp Is Nothing AndAlso l_ListeGeeigneteSchienenTyp.Count > 0 Then
