@@ -37,7 +37,7 @@ Namespace Renvotro.Gestellsystem
 
 #Region "Modulklemmen"
 
-        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.EndklemmAbstand_m
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 ' Without an end clamp for the module, this falls back to 33 mm, the same value as
                 ' c_ENDKLEMMABSTAND_M. Otherwise the clamp's distance in mm is converted to m, so
@@ -85,7 +85,7 @@ Namespace Renvotro.Gestellsystem
 
 #Region "Schienen"
 
-        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.KragarmEindimensional_m
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' The cantilever is always taken for portrait orientation, whatever the field
                 ' uses.
@@ -101,7 +101,7 @@ Namespace Renvotro.Gestellsystem
         ''' </summary>
         ''' <value>Maximalen Befestigungsmittelabstand in Metern.</value>
         ''' <returns>maximalerBefestigungsmittelabstand_m</returns>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.MaximalerBefestigungsMittelabstandErsteDimension_m
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The allowed spacing for the module rail comes from its structural table, looked
                 ' up by roof pitch, module height for the orientation, wind pressure and ground
@@ -119,7 +119,7 @@ Namespace Renvotro.Gestellsystem
         ''' </summary>
         Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean,
                                                                                     ByVal p_MaxDKAbstand_m As Decimal,
-                                                                                    ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.MaximalerBefestigungsMittelabstandErsteDimension_m
+                                                                                    ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The extra arguments are ignored, so the result depends only on the orientation.
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
@@ -134,7 +134,7 @@ Namespace Renvotro.Gestellsystem
         ''' Maximale Schienenlänge in Metern 
         ''' </summary>
         ''' <value>Maximale Schienenlänge in Metern</value>
-        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.MaximaleSchienenlaenge_m
+        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 ' This is a separate literal from c_MAX_SCHIENENLAENGE_M, so changing one does not
                 ' change the other.
@@ -148,13 +148,13 @@ Namespace Renvotro.Gestellsystem
         ''' Schienenbreite in Metern
         ''' </summary>
         ''' <value>Schienenbreite in Metern</value>
-        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.SchienenbreiteEindimensional_m
+        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return CDec(0.1)
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestell.Toleranz_m
+        Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return CDec(0)
             End Get
