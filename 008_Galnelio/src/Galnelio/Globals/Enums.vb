@@ -31,6 +31,8 @@ Namespace Galnelio.Globals
             ZahlNachStellen6
             ZahlNachStellen6MitTausendertrennzeichen
             ZahlMitNoetigenAberMaximal8NachStellenGetrimmt
+            ''' <summary>Die ganze Zahl (ZahlOhneNachkommaStellen) unter dem Namen, den die Designer der Generatordaten setzen.</summary>
+            [Integer] = ZahlOhneNachkommaStellen
         End Enum
 
         ''' <summary>Vorsatz einer Einheit (ohne, Kilo).</summary>
