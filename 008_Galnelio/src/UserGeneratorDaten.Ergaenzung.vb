@@ -32,4 +32,12 @@ Partial Public Class UserGeneratorDaten
         Me.Visible = p_Aktiv
     End Sub
 
+    ''' <summary>
+    ''' Der Sprachtext eines Schlüssels (getSprachtext), unter dem kurzen Namen, den allowToNavigate
+    ''' für die Meldung nutzt.
+    ''' </summary>
+    Private Function r(ByVal p_TextKey As String) As String
+        Return getSprachtext(p_TextKey)
+    End Function
+
 End Class
