@@ -51,7 +51,7 @@ Partial Public Class UserPVSpeicherErgebnis
     ''' Prepares the panel each time it is opened: hides it, lets handlers fill in the project
     ''' values, then fixes the layout. Overridable so derived panels can change these steps.
     ''' </summary>
-    Public Overridable Sub setAktiv()
+    Public Overridable Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
 
         ' The panel stays hidden while values are written and controls are resized. This method
         ' never makes it visible again.

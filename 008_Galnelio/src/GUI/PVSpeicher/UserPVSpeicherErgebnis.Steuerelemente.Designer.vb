@@ -18,6 +18,13 @@ Partial Public Class UserPVSpeicherErgebnis
     Friend WithEvents grpEigenverbrach As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents grpGehaltenesDachgewichtRechts As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents pgrAnlageErtrag As Galnelio.Controls.LabelLanguage
+    Friend WithEvents txtWattProAkkuKapazitaet As Galnelio.Controls.TextBox
+    Friend WithEvents txtMaximaleAuslastung As Galnelio.Controls.TextBox
+    Friend WithEvents txtMaximalArbeit As Galnelio.Controls.TextBox
+    Friend WithEvents txtAkkkuKapazitaetFuerWintersonnenwendtag As Galnelio.Controls.TextBox
+    Friend WithEvents txtMaximaleErzeugungsleistung As Galnelio.Controls.TextBox
+    Friend WithEvents txtAkkuKapazitaetBeiMaxErzeugungsleistung As Galnelio.Controls.TextBox
+    Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
 
     Public Sub New()
         InitializeComponent()
@@ -65,7 +72,14 @@ Partial Public Class UserPVSpeicherErgebnis
         Me.grpEigenverbrach = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpEigenverbrach", .Visible = False}
         Me.grpGehaltenesDachgewichtRechts = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpGehaltenesDachgewichtRechts", .Visible = False}
         Me.pgrAnlageErtrag = New Galnelio.Controls.LabelLanguage() With {.Name = "pgrAnlageErtrag", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts, Me.pgrAnlageErtrag}
+        Me.txtWattProAkkuKapazitaet = New Galnelio.Controls.TextBox() With {.Name = "txtWattProAkkuKapazitaet", .Visible = False}
+        Me.txtMaximaleAuslastung = New Galnelio.Controls.TextBox() With {.Name = "txtMaximaleAuslastung", .Visible = False}
+        Me.txtMaximalArbeit = New Galnelio.Controls.TextBox() With {.Name = "txtMaximalArbeit", .Visible = False}
+        Me.txtAkkkuKapazitaetFuerWintersonnenwendtag = New Galnelio.Controls.TextBox() With {.Name = "txtAkkkuKapazitaetFuerWintersonnenwendtag", .Visible = False}
+        Me.txtMaximaleErzeugungsleistung = New Galnelio.Controls.TextBox() With {.Name = "txtMaximaleErzeugungsleistung", .Visible = False}
+        Me.txtAkkuKapazitaetBeiMaxErzeugungsleistung = New Galnelio.Controls.TextBox() With {.Name = "txtAkkuKapazitaetBeiMaxErzeugungsleistung", .Visible = False}
+        Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel() With {.Name = "FlowLayoutPanel1", .Visible = False}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts, Me.pgrAnlageErtrag, Me.txtWattProAkkuKapazitaet, Me.txtMaximaleAuslastung, Me.txtMaximalArbeit, Me.txtAkkkuKapazitaetFuerWintersonnenwendtag, Me.txtMaximaleErzeugungsleistung, Me.txtAkkuKapazitaetBeiMaxErzeugungsleistung, Me.FlowLayoutPanel1}
             Me.Controls.Add(ctrl)
         Next
     End Sub
