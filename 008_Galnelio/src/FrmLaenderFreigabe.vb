@@ -12,8 +12,8 @@ Public Class FrmLaenderFreigabe
 
     Sub New(ByVal p_parent As Form, _
             ByVal p_title As String, _
-         ByVal verfuegbare_Laender As List(Of Laenderfreigabe.Land), _
-         ByVal freigabe As Laenderfreigabe.Laenderfreigabe)
+         ByVal verfuegbare_Laender As List(Of Galnelio.Artikel.Laenderfreigabe.Land), _
+         ByVal freigabe As Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe)
 
         MyBase.New(p_parent, p_title)
 
@@ -29,7 +29,7 @@ Public Class FrmLaenderFreigabe
 
     End Sub
 
-    ReadOnly Property Freigabe() As Laenderfreigabe.Laenderfreigabe
+    ReadOnly Property Freigabe() As Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe
         Get
             ' Reflects the control's current selection even after cancel, so check for
             ' DialogResult.OK first.
