@@ -288,6 +288,9 @@ Partial Public Class Projekt
 
 #Region "Werte der Projektdatei"
 
+    ''' <summary>Ob das Projekt seit dem Anlegen, Laden oder Speichern geändert wurde (ein neues gilt als ungeändert).</summary>
+    Public Property Geaendert As Boolean
+
     ''' <summary>Neigung und Ausrichtung des Dachs, wie ReadXml sie aus der Projektdatei liest.</summary>
     Public Property Dachneigung_Grad As Decimal
     Public Property Dachausrichtung_Grad As Decimal
@@ -320,6 +323,103 @@ Partial Public Class Projekt
         Get
             Return SchneelastAmBoden_Manuell
         End Get
+    End Property
+
+#End Region
+
+#Region "Werte unter den Namen von Projekt.6"
+
+    ''' <summary>Der Leistungsfaktor (cos phi) und ob er gesetzt ist: m_Leistungsfaktor_CosPhi(_checked).</summary>
+    Private ReadOnly Property hasLeistungs_Faktor() As Boolean
+        Get
+            Return m_Leistungsfaktor_CosPhi_checked
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Leistungs_Faktor() As Decimal
+        Get
+            Return m_Leistungsfaktor_CosPhi
+        End Get
+    End Property
+
+    ''' <summary>Der Standort und die vom Anwender gesetzte Höhe (m_BenutzerHNN_m, ungesetzt -40000), aus denen getHNN_m die Höhe nimmt.</summary>
+    Private ReadOnly Property m_ortsangabe() As Galnelio.Standort.Standort
+        Get
+            Return m_Standort
+        End Get
+    End Property
+
+    Private ReadOnly Property m_HNN_m() As Decimal
+        Get
+            Return m_BenutzerHNN_m
+        End Get
+    End Property
+
+    ''' <summary>Die Programmversion, mit der die Projektdatei geschrieben wurde.</summary>
+    Private ReadOnly Property Projektdateiversion() As System.Version
+        Get
+            Return m_ProductVersion
+        End Get
+    End Property
+
+#End Region
+
+#Region "Lastprofil"
+
+    ''' <summary>Die Art des gewählten Lastprofils (der Name eines LastgangTyp, Lastprofil_TypGewaehlt).</summary>
+    Public Property Lastgangtyp() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+        Set(value As String)
+            m_LastprofilTyp_Gewaehlt = value
+        End Set
+    End Property
+
+    Public Function getLastgangTyp() As String
+        Return m_LastprofilTyp_Gewaehlt
+    End Function
+
+    Public Sub setLastgangTyp(ByVal p_LastgangTyp As String)
+        m_LastprofilTyp_Gewaehlt = p_LastgangTyp
+    End Sub
+
+    Public ReadOnly Property Lastgang_Typ() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
+    ''' <summary>Ob ein Lastprofil gewählt ist (Lastprofil_TypGewaehlt nicht leer).</summary>
+    Public ReadOnly Property avblLastprofile() As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(m_LastprofilTyp_Gewaehlt)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Art des gewählten Lastprofils als Name der Aufzählung, zum Vergleich mit der gefragten
+    ''' Art p_Typ; ohne gewähltes Profil der Name von LastgangTyp.Keiner.
+    ''' </summary>
+    Public Function ltpType(ByVal p_Typ As Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp) As String
+        If String.IsNullOrEmpty(m_LastprofilTyp_Gewaehlt) Then
+            Return Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Keiner.ToString()
+        End If
+        Return m_LastprofilTyp_Gewaehlt
+    End Function
+
+#End Region
+
+#Region "Speicher"
+
+    ''' <summary>Der Filter der Speicherauswahl (FilterPVSpeicher).</summary>
+    Public Property PVSpeicherFilter() As Galnelio.PVGenerator.FilterPVSpeicher
+        Get
+            Return FilterPVSpeicher
+        End Get
+        Set(value As Galnelio.PVGenerator.FilterPVSpeicher)
+            FilterPVSpeicher = value
+        End Set
     End Property
 
 #End Region
