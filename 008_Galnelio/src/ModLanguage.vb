@@ -10,4 +10,9 @@ Public NotInheritable Class ModLanguage
         Return Global.PVscout.Sprache.Sprache.getText(p_TextKey)
     End Function
 
+    ' A hidden text by its number: decodes nothing, gives the number as text.
+    Public Shared Function getLanguageStringStatic(ByVal p_Nummer As Integer) As String
+        Return p_Nummer.ToString()
+    End Function
+
 End Class
