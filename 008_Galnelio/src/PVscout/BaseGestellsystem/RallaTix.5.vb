@@ -17,7 +17,7 @@ Partial Public Class RallaTix
     ''' lower one counts only for framed modules without middle clamps. For example, 33, or 15 with
     ''' RAHMEN and no middle clamps, both give 340174.
     ''' </summary>
-    Private Function getInbusschraubeM8(p_PVModul As Galnelio.Artikel.PVModul, p_AnzahlMittelklemmen As Integer) As Artikel
+    Private Function getInbusschraubeM8(p_PVModul As Galnelio.Artikel.PVModul, p_AnzahlMittelklemmen As Integer) As Galnelio.Artikel.Artikel
 
         If p_PVModul Is Nothing Then
             Return Nothing

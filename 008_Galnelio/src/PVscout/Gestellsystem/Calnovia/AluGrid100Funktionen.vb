@@ -295,7 +295,7 @@ sprung:
 #Region "Bedienungsanleitung_AluGrid_Werkzeug"
     Public Shared Function getBedienungsanleitung_AluGrid_Werkzeug(ByVal sprache As Globalization.CultureInfo) As Galnelio.Artikel.Artikel
         Dim baareNum As String = String.Empty
-        Dim ano As Artikel = Nothing
+        Dim ano As Galnelio.Artikel.Artikel = Nothing
 
         ' sprache must not be Nothing, because its Name is read before any check. The culture name
         ' is compared against three fixed names, and any other culture returns Nothing.

@@ -308,7 +308,7 @@ Public MustInherit Class BasisGestellsystem
     ''' <summary>
     ''' Four end clamps per row along the rails. Example: a portrait field 3 modules high gives 12.
     ''' </summary>
-    Protected Shared Function errechneEndklemmen(ByVal p_DZ As Dachzeichnung) As Integer
+    Protected Shared Function errechneEndklemmen(ByVal p_DZ As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Integer
         For Each l_Modulfeld As Modulfield In p_DZ.ListeModulfelder
             If l_Modulfeld.IstHochformat Then
                 errechneEndklemmen += l_Modulfeld.PVModuleUebereinander * 4
@@ -323,7 +323,7 @@ Public MustInherit Class BasisGestellsystem
     ''' Both branches give the same product: two middle clamps per gap between neighbours, per row.
     ''' Example: 4 side by side and 3 high gives 3 * 2 * 3 = 18.
     ''' </summary>
-    Protected Shared Function errechneMittelklemmen(ByVal p_DZ As Dachzeichnung) As Integer
+    Protected Shared Function errechneMittelklemmen(ByVal p_DZ As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Integer
         For Each l_Modulfeld As Modulfield In p_DZ.ListeModulfelder
             If l_Modulfeld.IstHochformat Then
                 errechneMittelklemmen += (l_Modulfeld.PVModuleNebeneinander - 1) * 2 * l_Modulfeld.PVModuleUebereinander

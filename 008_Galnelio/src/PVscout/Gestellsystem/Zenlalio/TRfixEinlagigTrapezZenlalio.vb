@@ -251,13 +251,13 @@ Namespace PVscout.Gestellsystem.Zenlalio
         Public Overrides Function getStueckliste(ByVal p_Dachzeichung As Object) As List(Of IBillOfMaterialsItem)
             Dim l_liste As New List(Of IBillOfMaterialsItem)
             'das Extension Modell enthaelt bereits alle passenden Werte, da deren Berechnung sehr aufwändig ist, muss mit diesen gearbeitet werden.
-            Dim l_dz As Dachzeichnung = CType(p_Dachzeichung, Dachzeichnung)
+            Dim l_dz As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(p_Dachzeichung, Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Dim l_dzItem As BedarfsListe = l_dz.BedarfsListe
             ' If the roof drawing has no requirements list yet, the parts list stays empty;
             ' nothing is calculated here.
             If l_dzItem IsNot Nothing Then
                 'wenn in der DZ die Bedarfsliste noch nicht berechnet wurde, erfolgt auch hier keine Berechnung.
-                Dim l_Artikel As Artikel = Nothing
+                Dim l_Artikel As Galnelio.Artikel.Artikel = Nothing
                 If Me.Befestigungsmittel IsNot Nothing Then
                     If Me.Befestigungsmittel.istTRFixS() Then
                         ' TRfixS anchors are listed at half the counted fastener number, e.g. 40
