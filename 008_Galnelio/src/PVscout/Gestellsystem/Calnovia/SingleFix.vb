@@ -17,6 +17,13 @@ Namespace PVscout.Gestellsystem.Calnovia
         Inherits BasisGestellCalnovia
         Implements IEindimensionalesGestellsystem
 
+        ' The three SingleFix constructions getSingleFixArt tells apart.
+        Public Enum Art
+            SingleFixH
+            SingleFixMitSchiene
+            SingleFixMontageKit
+        End Enum
+
         Public Sub New()
             MyBase.New()
         End Sub

@@ -41,6 +41,8 @@ Namespace PVscout.Gestellsystem.MiveTro
 		Protected Const c_XML_ELEMENT_GESTELLBELEGUNG As String = "Gestellbelegung"
 		Protected Const c_XML_ELEMENT_BAUTENSCHUTZ As String = "Bautenschutz"
 		Protected Const c_XML_ATTRIBUT_TYP As String = "Typ"
+		' The attribute that carries a part's assembly-qualified type name, as c_XML_ATTRIBUT_TYP does for the fastener.
+		Protected Const XML_TYP_KLASSENNAME_KOMPLETT As String = "Typ"
 
 		'Geometrie - Konstanten
 		Protected Const c_BEFESTIGUNGSSMITTEL_BREITE_M As Decimal = 0.1D 'ca. 10 cm
