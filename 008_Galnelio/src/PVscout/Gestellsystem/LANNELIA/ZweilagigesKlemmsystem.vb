@@ -26,6 +26,8 @@ Namespace PVscout.Gestellsystem.LANNELIA
 	Partial Public Class ZweilagigesKlemmsystem
 		Inherits PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA
 		Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
+		' The attribute that carries a rail type's assembly-qualified name.
+		Private Const ClassNamespace As String = "Typ"
 
 	    Public Sub New()
 	        MyBase.New()

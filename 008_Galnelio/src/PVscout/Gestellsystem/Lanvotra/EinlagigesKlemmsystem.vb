@@ -9,6 +9,8 @@ Namespace PVscout.Gestellsystem.Lanvotra
 Partial Public Class EinlagigesKlemmsystem
     Inherits BasisGestellLanvotra
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
+    ' The attribute that carries the rail type's assembly-qualified name.
+    Private Const System_Klasse As String = "Typ"
 
     Public Sub New()
         MyBase.New()

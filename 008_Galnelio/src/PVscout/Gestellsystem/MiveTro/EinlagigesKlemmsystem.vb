@@ -9,6 +9,8 @@ Namespace PVscout.Gestellsystem.MiveTro
     Partial Public Class EinlagigesKlemmsystem
         Inherits BasisGestellMiveTro
         Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
+        ' The attribute that carries the rail type's assembly-qualified name.
+        Private Const XML_ASSEMBLY As String = "Typ"
 
         Public Sub New()
             MyBase.New()

@@ -9,6 +9,8 @@ Namespace PVscout.Gestellsystem.elmenia
 Partial Public Class Einlagig
     Inherits BasisGestellelmenia
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    ' The attribute that carries the rail type's assembly-qualified name.
+    Private Const NAME_TYPE As String = "Type"
 
     Public Sub New()
         MyBase.New()

@@ -5,6 +5,8 @@ Namespace PVscout.Gestellsystem.elmenia
 Partial Public Class EinlagigTrapez
     Inherits BasisGestellelmenia
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
+    ' Element and attribute name of the rail type (its assembly-qualified name).
+    Private Const XmlAttribute As String = "Schienentyp"
 
     Public Sub New()
         MyBase.New()
