@@ -424,7 +424,7 @@ Namespace PVscout.BaseGestellsystem
                 ' Every item must be a Galnelio.Stueckliste.BillOfMaterialsItem. Any other
                 ' IBillOfMaterialsItem makes CType throw InvalidCastException partway through,
                 ' after earlier items were already added.
-                r_bill.Add(CType(item, Galnelio.Stueckliste.BillOfMaterialsItem))
+                r_bill.addItem(CType(item, Galnelio.Stueckliste.BillOfMaterialsItem))
             Next
 
             Return r_bill

@@ -51,8 +51,8 @@ Partial Public Class Calnovia
 
         ' Clamps are added with packaging unit 1, while accessories use the packaging unit of
         ' their article.
-        If zudachKlemme IsNot Nothing Then r_bill.AddWithCombining(New BillOfMaterialsItem(-1, p_anzahlEndKlemmen, 1, zudachKlemme, dz_id))
-        If mittelKlemme IsNot Nothing Then r_bill.AddWithCombining(New BillOfMaterialsItem(-1, p_anzahlMittelKlemmen, 1, mittelKlemme, dz_id))
+        If zudachKlemme IsNot Nothing Then r_bill.joinItem(New BillOfMaterialsItem(-1, p_anzahlEndKlemmen, 1, zudachKlemme, dz_id))
+        If mittelKlemme IsNot Nothing Then r_bill.joinItem(New BillOfMaterialsItem(-1, p_anzahlMittelKlemmen, 1, mittelKlemme, dz_id))
 
         ' Leaves after the clamps, so systems without accessories never get the items below.
         If Me.istOhneZubehoer Then Return
@@ -89,9 +89,9 @@ Partial Public Class Calnovia
         ' clamps give 14.
         anzahl = p_anzahlEndKlemmen + p_anzahlMittelKlemmen
 
-        If hoehenArtikel IsNot Nothing Then r_bill.AddWithCombining(New BillOfMaterialsItem(-1, anzahl, hoehenArtikel.Verpackungseinheit, hoehenArtikel, dz_id))
-        If schraubenArtikel IsNot Nothing Then r_bill.AddWithCombining(New BillOfMaterialsItem(-1, anzahl, schraubenArtikel.Verpackungseinheit, schraubenArtikel, dz_id))
-        If zusatzArtikel IsNot Nothing Then r_bill.AddWithCombining(New BillOfMaterialsItem(-1, anzahl, zusatzArtikel.Verpackungseinheit, zusatzArtikel, dz_id))
+        If hoehenArtikel IsNot Nothing Then r_bill.joinItem(New BillOfMaterialsItem(-1, anzahl, hoehenArtikel.Verpackungseinheit, hoehenArtikel, dz_id))
+        If schraubenArtikel IsNot Nothing Then r_bill.joinItem(New BillOfMaterialsItem(-1, anzahl, schraubenArtikel.Verpackungseinheit, schraubenArtikel, dz_id))
+        If zusatzArtikel IsNot Nothing Then r_bill.joinItem(New BillOfMaterialsItem(-1, anzahl, zusatzArtikel.Verpackungseinheit, zusatzArtikel, dz_id))
 
     End Sub
 

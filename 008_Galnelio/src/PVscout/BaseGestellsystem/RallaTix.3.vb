@@ -159,7 +159,7 @@ Partial Public Class RallaTix
         For Each _item As Galnelio.[Interface].BillOfMaterials.IBillOfMaterialsItem In lstItems
             ' Every item from getStueckliste must be a BillOfMaterialsItem, or this cast throws
             ' and stops the loop part way.
-            r_bill.Add(CType(_item, BillOfMaterialsItem))
+            r_bill.addItem(CType(_item, BillOfMaterialsItem))
         Next
 
         Return r_bill
@@ -176,10 +176,10 @@ Partial Public Class RallaTix
         mittelklemme = Me.getMittelKlemme(p_PVModul)
 
         If endklemme IsNot Nothing Then
-            r_bill.Add(New BillOfMaterialsItem(-1, New Decimal(p_anzahlEndKlemmen), Decimal.One, endklemme, dachid))
+            r_bill.addItem(New BillOfMaterialsItem(-1, New Decimal(p_anzahlEndKlemmen), Decimal.One, endklemme, dachid))
         End If
         If mittelklemme Is Nothing Then Exit Sub
-        r_bill.Add(New BillOfMaterialsItem(-1, New Decimal(p_anzahlMittelKlemmen), Decimal.One, mittelklemme, dachid))
+        r_bill.addItem(New BillOfMaterialsItem(-1, New Decimal(p_anzahlMittelKlemmen), Decimal.One, mittelklemme, dachid))
 
     End Sub
     ''' <summary>
