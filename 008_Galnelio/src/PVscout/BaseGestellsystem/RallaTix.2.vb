@@ -35,9 +35,9 @@ Namespace PVscout.BaseGestellsystem
                 ' rail, manufacturer plus a trailing space, and hook. Without it, they get the
                 ' number of rail layers, rail, and hook.
                 If Me.istHerstellerImNamen Then
-                    returnValue = String.Format(Sprache.getText(""), schiene, Me.Hersteller.ToString & " ", typ)
+                    returnValue = String.Format(Sprache.Sprache.getText(""), schiene, Me.Hersteller.ToString & " ", typ)
                 Else
-                    returnValue = String.Format(Sprache.getText(""), Me.AnzahlSchienenLagen, schiene, typ)
+                    returnValue = String.Format(Sprache.Sprache.getText(""), Me.AnzahlSchienenLagen, schiene, typ)
                 End If
                 Return returnValue
             End Get
