@@ -24,6 +24,36 @@ Namespace Galnelio.Auslegung.Verkabelung
             Anschluss = p_Anschluss
             Anzahl = p_Anzahl
         End Sub
+
+        ' Die Namen, unter denen die Verkabelungsmaske und ModPVscout eine Strecke lesen und setzen.
+        ''' <summary>Die einfache Länge der Strecke in m.</summary>
+        Public Property Laenge As Decimal
+            Get
+                Return EinfacheLaenge_m
+            End Get
+            Set(value As Decimal)
+                EinfacheLaenge_m = value
+            End Set
+        End Property
+
+        Public Function getLaenge() As Decimal
+            Return EinfacheLaenge_m
+        End Function
+
+        Public Function getStecker() As Galnelio.Typ.Stecker
+            Return Stecker
+        End Function
+
+        Public Function getTyp() As Galnelio.Typ.Strecke
+            Return StreckenTyp
+        End Function
+
+        ''' <summary>Der Nennquerschnitt des Kabels der Strecke in mm² (0 ohne Kabel).</summary>
+        Public Function getQuerschnitt() As Decimal
+            If Kabel Is Nothing Then Return 0D
+            Return Kabel.Nennquerschnitt_mm2
+        End Function
+
     End Class
 
 End Namespace
