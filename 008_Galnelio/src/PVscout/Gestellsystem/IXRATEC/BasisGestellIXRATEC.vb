@@ -375,7 +375,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 			'Keinen Verbinder anlegen, um die Stückzahl anzugeben.
 			If gesAnzSchienen > 0 AndAlso benoetigterVerbinder <> "" Then
 				' The connector is added only if the article number resolves in the database.
-				Dim verbinder As Global.IXRATEC.Artikel.Unterkonstruktion = IXRATEC.ModDatenbankIXRATEC.getDatabaseArtikelIXRATEC(benoetigterVerbinder)
+				Dim verbinder As Global.IXRATEC.Artikel.Unterkonstruktion = ModDatenbankIXRATEC.getDatabaseArtikelIXRATEC(benoetigterVerbinder)
 				If Not verbinder Is Nothing Then
 					r_Bill.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, gesAnzSchienen, 1, verbinder, p_DachID))
 				End If
@@ -383,7 +383,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
 
 			If gesAnzahlVerbinder > 0 AndAlso benoetigterEndVerbinder <> "" Then
-				Dim EndVerbinder As Global.IXRATEC.Artikel.Unterkonstruktion = IXRATEC.ModDatenbankIXRATEC.getDatabaseArtikelIXRATEC(benoetigterEndVerbinder)
+				Dim EndVerbinder As Global.IXRATEC.Artikel.Unterkonstruktion = ModDatenbankIXRATEC.getDatabaseArtikelIXRATEC(benoetigterEndVerbinder)
 				If Not EndVerbinder Is Nothing Then
 					r_Bill.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, gesAnzahlVerbinder, 1, EndVerbinder, p_DachID))
 				End If

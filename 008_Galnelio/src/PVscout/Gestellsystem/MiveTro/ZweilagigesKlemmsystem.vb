@@ -12,6 +12,10 @@ Namespace PVscout.Gestellsystem.MiveTro
     Partial Public Class ZweilagigesKlemmsystem
         Inherits BasisGestellMiveTro
         Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell
+        ' Element names of the two rail types and the clamp system in the XML.
+        Private Const XML_MODUL_TRAEGERSCHIENENTYP As String = "ModulTraegerschienentyp"
+        Private Const XML_Grund_TRAEGERSCHIENENTYP As String = "GrundTraegerschienentyp"
+        Private Const XML_KLEMMSYSTEM As String = "Klemmsystem"
 
         Public Sub New()
             MyBase.New()
@@ -376,7 +380,7 @@ Namespace PVscout.Gestellsystem.MiveTro
                 If Not l_Endklemme Is Nothing Then
                     lListe.Add(New Stueckliste.BillOfMaterialsItem(-1, lEndklemmeAnzahl, 1, l_Endklemme, l_Dachzeichung.ID))
                 End If
-                If Modul.ModulRahmen = Typ.PVModulrahmen.RAHMEN Then
+                If Modul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
                     'die Endklemmen werden bei LorvofenModulen nicht mehr benötigt
                 End If
             End If
@@ -389,7 +393,7 @@ Namespace PVscout.Gestellsystem.MiveTro
                 If Not mittelKlemme Is Nothing Then
                     lListe.Add(New Stueckliste.BillOfMaterialsItem(-1, lMittelklemmeAnzahl, 1, mittelKlemme, l_Dachzeichung.ID))
                 End If
-                If Modul.ModulRahmen = Typ.PVModulrahmen.RAHMEN Then
+                If Modul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
                     'die Mittelklemmenn werden bei LorvofenModulen nicht mehr benötigt
                 End If
             End If
