@@ -5,7 +5,7 @@ Imports Galnelio.Dachzeichnung.Data
 
 Namespace PVscout.Gestellsystem.IXRATEC
     Public Class GeneratorEinheitControl
-        Inherits BasisEinheit
+        Inherits Galnelio.Dachzeichnung.Controls.BasisEinheit
         Private m_ObjekteInitialisiert As Boolean
         Private m_LinkerNachbar As GeneratorEinheitControl
         Private m_RechterNachbar As GeneratorEinheitControl
