@@ -187,7 +187,7 @@ Public Class GeneratorEinheitControl
 
     Public Overrides Function getData(ByVal pvmodule As System.Collections.Generic.IEnumerable(Of Galnelio.Dachzeichnung.Data.PVModul)) As Galnelio.Dachzeichnung.Data.IGeneratoreinheit
         Dim neueModule As New List(Of Galnelio.Dachzeichnung.Data.PVModul)
-        For Each modul In PV_Module
+        For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In PV_Module
             Dim neuesModul = findeModul(modul, pvmodule)
             neueModule.Add(neuesModul)
         Next
@@ -195,7 +195,7 @@ Public Class GeneratorEinheitControl
         Dim neueZusammenhaengende As New List(Of System.Collections.Generic.IList(Of Galnelio.Dachzeichnung.Data.PVModul))
         For Each element In Me.ZusammengehoerigeElemente
             neueZusammenhaengende.Add(New List(Of Galnelio.Dachzeichnung.Data.PVModul))
-            For Each modul In element
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In element
                 DirectCast(neueZusammenhaengende(neueZusammenhaengende.Count - 1), List(Of Galnelio.Dachzeichnung.Data.PVModul)).Add(findeModul(modul, pvmodule))
             Next
         Next
@@ -204,7 +204,7 @@ Public Class GeneratorEinheitControl
         ' no module pointing at a half-built unit.
         Dim dataELement As New GeneratorEinheitData(ID, neueModule, neueZusammenhaengende)
 
-        For Each modul In neueModule
+        For Each modul As Galnelio.Dachzeichnung.Data.PVModul In neueModule
             ' Reassigns the data modules to this unit. A module shared with another unit ends up
             ' owned by whichever unit converts last.
             modul.PvGeneratorEinheit = dataELement
