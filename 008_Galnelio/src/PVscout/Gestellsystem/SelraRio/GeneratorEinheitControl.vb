@@ -152,7 +152,7 @@ Public Class GeneratorEinheitControl
         ' Alle geladen Elemente eines Gestellsystems in eine Liste aufnehmen
         Dim einlesungselemente As New List(Of GeneratorEinheitControl)
         Dim temp_element As GeneratorEinheitControl
-        For Each pv In pvmodule
+        For Each pv As PVModul In pvmodule
             ' pv im Control-Namespace
             If TypeOf pv.PvGeneratorEinheit Is GeneratorEinheitControl Then
                 ' Element (welches Base-Klasse aller PVmodul-Gestellsystemen ist)
