@@ -85,7 +85,7 @@ Namespace Calnovia.Artikel
 			If Not Double.IsNaN(CDbl(p_objA.SchraubenLaenge_mm)) AndAlso Not Double.IsNaN(CDbl(p_objB.SchraubenLaenge_mm)) AndAlso p_objA.SchraubenLaenge_mm <> p_objB.SchraubenLaenge_mm Then Return False
 			If Not Double.IsNaN(CDbl(p_objA.SchraubenLaenge_mm)) AndAlso Not Double.IsNaN(CDbl(p_objB.SchraubenLaenge_mm)) AndAlso p_objA.SchraubenLaenge_mm <> p_objB.SchraubenLaenge_mm Then Return False
 			If Not Haken.Variante.Equals(p_objA.KlickTopVariante, p_objB.KlickTopVariante) Then Return False
-			If Not StatikWerteTabelle.Equals(p_objA.m_StatikWerteTabelle, p_objB.m_StatikWerteTabelle) Then Return False
+			If Not Galnelio.Statik.StatikWerteTabelle.Equals(p_objA.m_StatikWerteTabelle, p_objB.m_StatikWerteTabelle) Then Return False
 
 			' The Trapezblechhalter measures a to d and Wellenraster are never compared, so hooks
 			' that differ only there count as equal.

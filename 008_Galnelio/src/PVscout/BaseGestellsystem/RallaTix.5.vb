@@ -175,7 +175,7 @@ Partial Public Class RallaTix
             ' 2.0, the next gets 3.0 at 0 and 2.0 at 3.0. The first piece lands at 0 only if the
             ' pieces add up to SchienenLaenge_m.
             If wechseln = True Then
-                referenzindex = TryCast(it, Data.Rail).SchienenLaenge_m
+                referenzindex = TryCast(it, Galnelio.Dachzeichnung.Data.Rail).SchienenLaenge_m
                 For h = listeIProfil.Count - 1 To 0 Step -1
                     referenzindex -= CType(listeIProfil.Item(h).Laenge_m, Single)
                     Dim it2 As Item = konvertiereIProfilZuRailOderCrossrailVonGrundschiene(it, listeIProfil.Item(h), referenzindex)
