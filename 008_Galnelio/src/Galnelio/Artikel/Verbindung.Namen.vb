@@ -1,0 +1,18 @@
+Namespace Galnelio.Artikel
+
+    ''' <summary>
+    ''' Das Anschlusssystem des Steckverbinders unter dem Namen, unter dem die Verkabelung
+    ''' (ModPVscout.55) es liest, wie bei Freischalter und Modulverteiler.
+    ''' </summary>
+    Partial Public Class Verbindung
+
+        ''' <summary>Anschlusssystem des Steckverbinders (Anschlussart).</summary>
+        Public ReadOnly Property DCAnschluss As Galnelio.Typ.Anschluss
+            Get
+                Return Me.Anschlussart
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
