@@ -1,0 +1,16 @@
+Namespace Galnelio.WetterdatenSynthese.Interface
+
+    ''' <summary>
+    ''' Die Rohdaten eines Standorts für die Wetterdatensynthese: seine Lage und die Reihen der
+    ''' Einstrahlung und der Temperatur.
+    ''' </summary>
+    Public Interface IRohdaten
+
+        Property Breitengrad As Double
+        Property Laengengrad As Double
+        Property Einstrahlungsdaten As Double()
+        Property Temperaturwerte As Double()
+
+    End Interface
+
+End Namespace
