@@ -3,6 +3,7 @@
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
 Partial Class UserGestellsystemCalnoviaAuslastung
+    Friend WithEvents BefestigungsmittelAufgabe As New Galnelio.Controls.ComboBox
     Friend WithEvents ButtonLanguage1 As Galnelio.Controls.ButtonLanguage
     Friend WithEvents cbGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents CheckBoxLanguage1 As Galnelio.Controls.CheckBoxLanguage
@@ -37,6 +38,8 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     Friend WithEvents ComboBoxTraegerprofil As New Galnelio.Controls.ComboBox
     Friend WithEvents comboGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents comboGestellsystemTypUebergeordnet As New Galnelio.Controls.ComboBox
+    Friend WithEvents GestellsystemListe As New Galnelio.Controls.ComboBox
+    Friend WithEvents HakenVarianteComboAufdach As New Galnelio.Controls.ComboBox
     Friend WithEvents LabelDescriptionValueUnitLanguage1 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
     Friend WithEvents LabelDescriptionValueUnitLanguage2 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
     Friend WithEvents LabelHinweis As New Galnelio.Controls.LabelLanguage
@@ -54,6 +57,7 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     Friend WithEvents lbl_modul_klemmen_spannmittel_hersteller As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblBefestigungshinweis As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblHinweisStatik As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents lbProfilArt As New System.Windows.Forms.ListBox
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
     Friend WithEvents ListView2 As System.Windows.Forms.ListView
     Friend WithEvents ListView3 As System.Windows.Forms.ListView
@@ -81,6 +85,8 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     Friend WithEvents PictureBox7 As Galnelio.Controls.PictureBox
     Friend WithEvents pictureBox_ModulKlemmen As New Galnelio.Controls.PictureBox
     Friend WithEvents Registerkarten1 As Galnelio.Controls.Navigation.Registerkarten
+    Friend WithEvents TraegerProfilGtLv As New Galnelio.Controls.ListView
+    Friend WithEvents TraegerProfilLv As New Galnelio.Controls.ListView
     Friend WithEvents txtSpannungsLaengeModulKlemmen As New Galnelio.Controls.TextBox
     Friend WithEvents UserGestellsystemkonfigurationFixZ1 As UserGestellsystemkonfigurationFixZ
 End Class
