@@ -561,6 +561,13 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
+    ''' <summary>Das Dachelement, in dem die Modulfelder angelegt werden (RoofElemente1), unter dem Namen der Modulfeld-Ansicht.</summary>
+    Public ReadOnly Property AktivesElement As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
     Public ReadOnly Property RoofElements As RoofElemente
         Get
             Return Me.RoofElemente1

@@ -70,7 +70,7 @@ Partial Public Class UserModulfeld
 
             ' CType throws if the active element is not a RoofElemente, and nothing in this method
             ' catches it.
-            myRoofElement = CType(CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente)
+            myRoofElement = CType(CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente)
 
             myRoofElement.AddModulfeldInRowColAbPunkt(myX + myRoofElement.Origin_cm.X,
                                                       myRoofElement.Origin_cm.Y - myY,
@@ -80,7 +80,7 @@ Partial Public Class UserModulfeld
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), CType(cbStartPosition.SelectedItem, StartPosition), -1, False)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), CType(cbStartPosition.SelectedItem, StartPosition), -1, False)
 
         Else
 
@@ -88,16 +88,16 @@ Partial Public Class UserModulfeld
             ' for no selection, adds nothing, yet the refresh below still runs.
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSOBEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSOBEN, -1, False)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSUNTEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSUNTEN, -1, False)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSOBEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSOBEN, -1, False)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSUNTEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSUNTEN, -1, False)
             End Select
 
         End If
@@ -136,7 +136,7 @@ Partial Public Class UserModulfeld
 
             End Try
 
-            currentDachWorkGroup = CType(CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente)
+            currentDachWorkGroup = CType(CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente)
 
             ' Integer.MaxValue is passed as the count, so the count itself never limits the field.
             currentDachWorkGroup.AddModulfeldAnzahlAbPunkt(reihenAnzahlGerade, Integer.MaxValue,
@@ -146,22 +146,22 @@ Partial Public Class UserModulfeld
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, CType(cbStartPosition.SelectedItem, StartPosition), -1)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, CType(cbStartPosition.SelectedItem, StartPosition), -1)
 
         Else
 
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSOBEN, -1)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSUNTEN, -1)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSOBEN, -1)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSUNTEN, -1)
             End Select
 
         End If
@@ -184,7 +184,7 @@ Partial Public Class UserModulfeld
         If rbAnzahlNachLaenge.Checked Then
 
             Try
-                Dim dachZeichnungControl As GUI.PVGenerator.UserDachZeichnung = CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung)
+                Dim dachZeichnungControl As GUI.PVGenerator.UserDachZeichnung = CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung)
 
                 laenge_m = CSng(tbLaengeNachAnzahl.Text)
 
@@ -215,7 +215,7 @@ Partial Public Class UserModulfeld
             Try
                 anzahlModule = CInt(tbAnzahlModuleNachAnzahl.Text)
 
-                uebergreifendeGruppe = CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung)
+                uebergreifendeGruppe = CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung)
 
                 If TypeOf uebergreifendeGruppe.Dachzeichnung.Daten Is DatenDachzeichnung Then
 
@@ -261,29 +261,29 @@ Partial Public Class UserModulfeld
 
             ' The origin is read through the same cast chain twice, so the active element must be
             ' a RoofElemente or the cast throws.
-            CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahlAbPunkt(reihenAnzahlGerade, anzahlModule,
-                myX + CType(CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente).Origin_cm.X,
-                CType(CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente).Origin_cm.Y - myY,
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahlAbPunkt(reihenAnzahlGerade, anzahlModule,
+                myX + CType(CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente).Origin_cm.X,
+                CType(CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente).Origin_cm.Y - myY,
                 False, -1, False)
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, CType(cbStartPosition.SelectedItem, StartPosition), -1)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, CType(cbStartPosition.SelectedItem, StartPosition), -1)
 
         Else
 
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSOBEN, -1)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSUNTEN, -1)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSOBEN, -1)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).AktiveDachseite.Tag, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSUNTEN, -1)
             End Select
 
         End If

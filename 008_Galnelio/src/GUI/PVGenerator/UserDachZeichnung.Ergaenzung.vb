@@ -16,6 +16,12 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    Public ReadOnly Property Dachzeichnung As Galnelio.Dachzeichnung.UserRoofComplete
+        Get
+            Return Me.Roof1
+        End Get
+    End Property
+
     Public ReadOnly Property Zeichnung As Galnelio.Dachzeichnung.UserRoofComplete
         Get
             Return Me.Roof1
