@@ -54,7 +54,7 @@ Partial Class FrmPVSpeicher
     Friend WithEvents tb_MaxStrangspannung As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents cb_Netzparallel As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cb_Foerderfaehig As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cb_Drehstromfaehig As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents cb_Drehstromfaehig As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents cb_PVSWRSet As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cb_WRKompatiblitaet As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents bu_WRKompatilitaet As Galnelio.Controls.ButtonLanguage
