@@ -73,8 +73,8 @@ Partial Public Class UserDachZeichnung
 
                                         Dim _tmp As StatischesModulfeld = DirectCast(tmp, StatischesModulfeld)
 
-                                        Dim ListeRailsInFeld As List(Of Rail) = New List(Of Rail)
-                                        Dim ListeRafterPointInFeld As List(Of RafterPoint) = New List(Of RafterPoint)
+                                        Dim ListeRailsInFeld As List(Of Galnelio.Dachzeichnung.Controls.Rail) = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
+                                        Dim ListeRafterPointInFeld As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
                                         For Each rail In Me.PDatenDachzeichnung.ListeSchienen
 
@@ -92,7 +92,7 @@ Partial Public Class UserDachZeichnung
 
                                                     ListeRailsInFeld.Add(rail)
 
-                                                    For Each rp As RafterPoint In PDatenDachzeichnung.ListeRafterPoints
+                                                    For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In PDatenDachzeichnung.ListeRafterPoints
 
                                                         ' Rafter points are taken from the box spanned by
                                                         ' the rail's R1 and R2, edges included. This only

@@ -36,7 +36,7 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
         Me.BackColor = SystemColors.Control
         Me.Visible = True
 
-        Dim modlist As PVModul() = ModPVscout.getPVModulDatabase
+        Dim modlist As Galnelio.Artikel.PVModul() = ModPVscout.getPVModulDatabase.ToArray()
 
         cmbRahmen.Items.Clear()
 
