@@ -11,49 +11,6 @@ Namespace GUI.Auslegung
 
 #Region " Events foer linke und rechte Moduse "
 
-        ''' <summary>
-        ''' Bei Klick wird das Menue zum Auswaehlen eines guelitgen Kabels mit dem VerschaltungsObjekt von links erstellt falls vorhanden
-        ''' </summary>
-        ''' <param name="sender"></param>
-        ''' <param name="e"></param>
-        ''' <remarks></remarks>
-        Private Sub openVerkabelungWRbisPV_click(ByVal sender As Object, ByVal e As System.EventArgs)
-            Try
-                ' TryCast gives Nothing for an EventArgs that is not a MouseEventArgs, so reading
-                ' Button then throws and ends in the Catch below.
-                If TryCast(e, System.Windows.Forms.MouseEventArgs).Button = MouseButtons.Left Then
-                    ' Outside quick design the wiring is assigned and valid cables are attached.
-                    ' In quick design only stromProPhaseergaenzen runs, so no cable lookup takes
-                    ' place.
-                    If (Not Project.schnellauslegen) Then
-                        ' The same index and peripheral pair are passed on both sides.
-                        WeiseVerschaltungeneineVerschaltunggleichZu(m_VerschaltungsIndex, Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.PV, m_VerschaltungsIndex, Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.PV)
-                        'Rows aus Datenbank holen, wenn Index >0 AAch Fehlermeldung aktivieren
-                        'Hole gueltige Kabel aus Datenbank in abhaengig von Kabelverschaltung.
-                        Call haengeGueltigeKabelAnSelectedVerschaltung(m_VerschaltungsIndex, Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.PV)
-                    Else
-                        Call stromProPhaseergaenzen(m_VerschaltungsIndex, Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.PV, "A")
-                    End If
-
-                    ' The border is only redrawn while a form of the application is active and the
-                    ' highlight colour is not already AliceBlue.
-                    If (Form.ActiveForm IsNot Nothing) AndAlso m_ColorHighlighting <> Color.AliceBlue Then
-                        drawBorder(Farbe, Color.AliceBlue)
-                    End If
-                End If
-            Catch ex As Exception
-
-#If ProjektStatus = "Alpha" Then
-                ' Alpha builds rethrow so the error surfaces; all other builds only log it and the
-                ' click is dropped.
-                Throw
-#End If
-
-                ' Message and stack trace are joined into one log line.
-                Call Log.Write(ex.Message & " " & ex.StackTrace, , 71)
-            End Try
-        End Sub
-
         Private Sub openVerkabelungWRbisPV_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
             Me.BackColor = Color.AliceBlue
