@@ -220,6 +220,18 @@ Namespace Datentypen
             End Set
         End Property
 
+        Public ReadOnly Property Anzahl_Straenge() As Integer
+            Get
+                Return m_AnzStrings
+            End Get
+        End Property
+
+        Public ReadOnly Property Anzahl_Module_im_Strang() As Integer
+            Get
+                Return m_AnzModuleProString
+            End Get
+        End Property
+
         Public ReadOnly Property AnzahlModule() As Integer
             Get
                 Return getAnzahlModule()
