@@ -49,8 +49,8 @@ Partial Public Class Verschaltung
                     ' Sized like the distributor case: cold module voltage times the modules on
                     ' terminal 0, hot module current times all strings.
                     Dim dcFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
-                        CSng(Me.Strang.getModulspannung(ModPVscout.MinTemperatur, 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
-                        CSng(Me.Strang.getModulstrom(ModPVscout.MaxTemperatur, 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
+                        CSng(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
+                        CSng(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                         p_anzStrings, False, False), Global.PVscout.Artikel.Freischalter)
                     If dcFreischalter IsNot Nothing Then
                         Me.Freischalterliste = New Galnelio.Stufe.Freischalter(dcFreischalter, 1)
@@ -103,8 +103,8 @@ Partial Public Class Verschaltung
                         End If
                         Dim geeigneterModulverteiler As Galnelio.Artikel.Modulverteiler = CType(ModPVscout.getGeeignetenModulverteiler(CInt(strangzahlProModulverteiler), gespiegelt, False), Galnelio.Artikel.Modulverteiler)
                         If geeigneterModulverteiler IsNot Nothing _
-                            AndAlso (geeigneterModulverteiler.EingangstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.MaxTemperatur, 1000D, False) * strangzahlProModulverteiler) _
-                            And geeigneterModulverteiler.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.MinTemperatur, 1000D, False) * p_anzPVModuleProString)) Then
+                            AndAlso (geeigneterModulverteiler.EingangstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * strangzahlProModulverteiler) _
+                            And geeigneterModulverteiler.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
 
                             Dim hinzugefuegteStraenge As Integer = 0
                             For intAnschluss As Integer = 0 To i - 1
@@ -141,8 +141,8 @@ Partial Public Class Verschaltung
                                 ' uses module current at maximum temperature, the highest value of
                                 ' each over the temperature range.
                                 Dim DCFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
-                                    CSng(Me.Strang.getModulspannung(ModPVscout.MinTemperatur, 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
-                                    CSng(Me.Strang.getModulstrom(ModPVscout.MaxTemperatur, 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
+                                    CSng(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
+                                    CSng(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                                     i, False, True), Global.PVscout.Artikel.Freischalter)
 
                                 If Not DCFreischalter Is Nothing Then
@@ -237,8 +237,8 @@ Partial Public Class Verschaltung
                     If intHalb * Me.Strang.Kurzschlussstrom <= Me.Wechselrichter.EingangsstromMax And _
                         intHalb / freischalter.AnzMPPTracker <= i AndAlso _
                         Not freischalter Is Nothing AndAlso _
-                        (freischalter.EingangsstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.MaxTemperatur, 1000D, False) * intHalb) And _
-                        freischalter.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.MinTemperatur, 1000D, False) * p_anzPVModuleProString)) Then
+                        (freischalter.EingangsstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * intHalb) And _
+                        freischalter.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
                         Dim links As Integer = 0
                         For rechts As Integer = 0 To i - 1
                             Try
