@@ -36,6 +36,23 @@ Partial Public Class Verschaltung
         Return berechneAnzahlPVModule() * Me.PVModul.calcImpp(p_Temperatur_grad, p_EinstrahlungsKlasse, False) * Me.PVModul.calcVmpp(p_Temperatur_grad, p_EinstrahlungsKlasse, False)
     End Function
 
+    Private m_Verbindungssystem As Typ.Anschluss
+
+    ''' <summary>
+    ''' Das Steckersystem der Verschaltung (Verschaltung.17 gibt es an die Y-Stecker-Varianten
+    ''' weiter); ungesetzt das DC-Anschlusssystem des Moduls.
+    ''' </summary>
+    Public Property Verbindungssystem As Typ.Anschluss
+        Get
+            If m_Verbindungssystem Is Nothing AndAlso PVModul IsNot Nothing Then Return PVModul.TypDCAnschluss
+            Return m_Verbindungssystem
+        End Get
+        Set(value As Typ.Anschluss)
+            m_Verbindungssystem = value
+        End Set
+    End Property
+
 End Class
+
 
 End Namespace
