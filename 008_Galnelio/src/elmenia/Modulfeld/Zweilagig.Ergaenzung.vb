@@ -10,6 +10,13 @@ Namespace elmenia.Modulfeld
 			Return p_Wert_mm / 10
 		End Function
 
+		' Querformat: das Feld liegt nicht hochkant.
+		Private ReadOnly Property istModulLandscape As Boolean
+			Get
+				Return Not Me.ModulausrichtungHochkant
+			End Get
+		End Property
+
 	End Class
 
 End Namespace
