@@ -138,10 +138,10 @@ Partial Class FrmPVSpeicher
         If Frm.DialogResult <> DialogResult.OK Then Exit Sub
         ' Kept even while a product is edited, so it becomes the starting point for the next
         ' product.
-        m_Freigabe = Frm.Laenderfreigabe
+        m_Freigabe = Frm.Freigabe
 
         If m_aktuelzuEditierendesPVSpeicher Is Nothing Then Exit Sub
-        m_aktuelzuEditierendesPVSpeicher.Laenderfreigabe = Frm.Laenderfreigabe
+        m_aktuelzuEditierendesPVSpeicher.Laenderfreigabe = Frm.Freigabe
     End Sub
 
     Private Sub buEditNichtEigenePVspeicher_Click(sender As Object, e As EventArgs)

@@ -21,62 +21,62 @@ Namespace GUI.PVGenerator
                 With p_FilterPVModule
 
                     'Spannung
-                    If .UseSpannungsbereich Then
+                    If .SpannungsBereich_checked Then
                         Me.chkSpannungsbereich.Checked = True
-                        Me.numSpannungsbereichVon.Text = CStr(.minSpannungsbereich)
-                        Me.numSpannungsbereichBis.Text = CStr(.maxSpannungsbereich)
+                        Me.numSpannungsbereichVon.Text = CStr(.SpannungsBereich_Von_V)
+                        Me.numSpannungsbereichBis.Text = CStr(.SpannungsBereich_Bis_V)
                     Else
                         Me.chkSpannungsbereich.Checked = False
                     End If
 
                     'Leistung
-                    If .UseLeistungsbereich Then
+                    If .LeistungsBereich_checked Then
                         Me.chkLeistungsbereich.Checked = True
-                        Me.numLeistungsbereichVon.Text = CStr(.minLeistungsbereich)
-                        Me.numLeistungsbereichBis.Text = CStr(.maxLeistungsbereich)
+                        Me.numLeistungsbereichVon.Text = CStr(.LeistungsBereich_Von_Wp)
+                        Me.numLeistungsbereichBis.Text = CStr(.LeistungsBereich_Bis_Wp)
                     Else
                         Me.chkLeistungsbereich.Checked = False
                     End If
 
                     'Strom
-                    If .UseStrom Then
+                    If .StromBereich_checked Then
                         Me.chkStrom.Checked = True
-                        Me.numStromVon.Text = CStr(.minStrom)
-                        Me.numStromBis.Text = CStr(.maxStrom)
+                        Me.numStromVon.Text = CStr(.StromBereich_Von_A)
+                        Me.numStromBis.Text = CStr(.StromBereich_Bis_A)
                     Else
                         Me.chkStrom.Checked = False
                     End If
 
                     'Abmessung: Länge
-                    If .UseLänge Then
+                    If .LaengeBereich_checked Then
                         Me.chkLänge.Checked = True
                         ' Stored lengths are divided by 1000 for display, so 1650 shows as 1.65.
                         ' The value is set before the limits further down, so it must already lie
                         ' within the control's current Minimum and Maximum, or NumericUpDown
                         ' throws ArgumentOutOfRangeException.
-                        Me.nUDLängeVon.Value = .minLänge / 1000
-                        Me.nUDLängeBis.Value = .maxLänge / 1000
+                        Me.nUDLängeVon.Value = .LaengeBereich_Von_mm / 1000
+                        Me.nUDLängeBis.Value = .LaengeBereich_Bis_mm / 1000
                     Else
                         Me.chkLänge.Checked = False
                     End If
 
                     'Abmessung: Breite
-                    If .UseBreite Then
+                    If .BreiteBereich_checked Then
                         Me.chkBreite.Checked = True
-                        Me.nUDBreiteVon.Value = .minBreite / 1000
-                        Me.nUDBreiteBis.Value = .maxBreite / 1000
+                        Me.nUDBreiteVon.Value = .BreiteBereich_Von_mm / 1000
+                        Me.nUDBreiteBis.Value = .BreiteBereich_Bis_mm / 1000
                     Else
                         Me.chkBreite.Checked = False
                     End If
 
                     'Modulrahmen
                     index = 0
-                    If .UseModulrahmen Then
+                    If .Rahmen_checked Then
                         Me.chkModulrahmen.Checked = True
                         ' The match is found by position in Items. The first match wins, and with
                         ' no match the previous selection stays.
                         For Each aktRahmen As Galnelio.Typ.PVModulrahmen In Me.cboModulrahmen.Items
-                            If aktRahmen = .Modulrahmen Then
+                            If aktRahmen = .Rahmen Then
                                 Me.cboModulrahmen.SelectedIndex = index
                                 Exit For
                             End If
@@ -100,10 +100,10 @@ Namespace GUI.PVGenerator
 
                     'Zellen
                     index = 0
-                    If .UseZellen Then
+                    If .Technologie_checked Then
                         Me.chkZellen.Checked = True
                         For Each aktZellen As Galnelio.Typ.Zellen In Me.cboZellen.Items
-                            If aktZellen = .Zellen Then
+                            If aktZellen = .Technologie Then
                                 Me.cboZellen.SelectedIndex = index
                                 Exit For
                             End If

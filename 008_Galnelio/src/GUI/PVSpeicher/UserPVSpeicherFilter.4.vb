@@ -240,15 +240,15 @@ Partial Public Class UserPVSpeicherFilter
             strPreviousFilterName = String.Empty
             ' A new filter takes the typed name; overwriting takes the name of the chosen saved
             ' filter.
-            If Not frmFilter.rb_FilterUeberschreiben.Checked Then
-                strPreviousFilterName = frmFilter.txt_FilterNamen.Text
+            If Not frmFilter.radioVorhandenerFilter.Checked Then
+                strPreviousFilterName = frmFilter.txtNeuerFilterName.Text
             Else
-                strPreviousFilterName = CStr(frmFilter.cb_GespeicherteFilter.SelectedItem)
+                strPreviousFilterName = CStr(frmFilter.cmbFilterWaehlen.SelectedItem)
             End If
-            Me.m_GespeicherteFilter.hinzufuegen(strPreviousFilterName, Me.getAktuellenFilter())
+            Me.m_GespeicherteFilter.setFilter(strPreviousFilterName, Me.getAktuellenFilter())
 
             ' Saved-filter mode is switched on only after overwriting an existing filter.
-            If Not frmFilter.rb_FilterUeberschreiben.Checked Then
+            If Not frmFilter.radioVorhandenerFilter.Checked Then
                 Me.rb_GespeicherterFilter.Checked = False
             Else
                 Me.rb_GespeicherterFilter.Checked = True
@@ -296,7 +296,7 @@ Partial Public Class UserPVSpeicherFilter
                     End If
 
                     ' Relies on m_GespeicherteFilter being set whenever the combobox has items.
-                    Me.m_GespeicherteFilter.loeschen(strFilterName)
+                    Me.m_GespeicherteFilter.loescheFilter(strFilterName)
                 End If
             End If
         End If
