@@ -62,7 +62,7 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
 
             Dim modulratio As New Hashtable
 
-            For Each modul As PVModul In modlist
+            For Each modul As Galnelio.Artikel.PVModul In modlist
 
                 ' Modules without a manufacturer name are not listed.
                 If Not String.IsNullOrEmpty(modul.getHersteller.getHerstellerBezeichnung) Then

@@ -43,7 +43,7 @@ Partial Public Class UserPVSpeicherFilter
         Dim pvSpeicherFilter As Galnelio.PVGenerator.FilterPVSpeicher = Nothing
 
 
-        Dim Land As Laenderfreigabe.Land
+        Dim Land As Galnelio.Artikel.Laenderfreigabe.Land
         If (g_projekt.ActiveLand IsNot Nothing) Then
             Land = g_projekt.ActiveLand
         Else
