@@ -188,18 +188,18 @@ Partial Public Class UserModulfeld
 
                 laenge_m = CSng(tbLaengeNachAnzahl.Text)
 
-                If Not dachZeichnungControl.Dachzeichnung.Modul Is Nothing Then
+                If Not dachZeichnungControl.Dachzeichnung.PVModul Is Nothing Then
                     ' Modules per row are the length divided by the module width DimX_m, rounded
                     ' to the nearest whole number. For example, 10 m with DimX_m 1.7 gives 5.88,
                     ' so 6 modules covering 10.2 m, more than the entered length. If Modul is
                     ' Nothing or not a PVModul, the count stays 0.
-                    If TypeOf dachZeichnungControl.Dachzeichnung.Modul Is PVModul Then
+                    If TypeOf dachZeichnungControl.Dachzeichnung.PVModul Is PVModul Then
 
                         ' Anzahl der Module in einer Reihe
-                        anzahlModule = CInt(laenge_m / CSng(CType(dachZeichnungControl.Dachzeichnung.Modul, PVModul).DimX_m))
+                        anzahlModule = CInt(laenge_m / CSng(CType(dachZeichnungControl.Dachzeichnung.PVModul, PVModul).DimX_m))
 
-                        If TypeOf dachZeichnungControl.Dachzeichnung.Daten Is DatenDachzeichnung Then
-                            CType(dachZeichnungControl.Dachzeichnung.Daten, DatenDachzeichnung).HatUebergreifendeGruppe()
+                        If TypeOf dachZeichnungControl.Dachzeichnung.Data Is DatenDachzeichnung Then
+                            CType(dachZeichnungControl.Dachzeichnung.Data, DatenDachzeichnung).HatUebergreifendeGruppe()
                         End If
                     End If
                 End If
@@ -217,10 +217,10 @@ Partial Public Class UserModulfeld
 
                 uebergreifendeGruppe = CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung)
 
-                If TypeOf uebergreifendeGruppe.Dachzeichnung.Daten Is DatenDachzeichnung Then
+                If TypeOf uebergreifendeGruppe.Dachzeichnung.Data Is DatenDachzeichnung Then
 
                     ' Es gibt eine übergreifende Gruppe
-                    If CType(uebergreifendeGruppe.Dachzeichnung.Daten, DatenDachzeichnung).HatUebergreifendeGruppe() Then
+                    If CType(uebergreifendeGruppe.Dachzeichnung.Data, DatenDachzeichnung).HatUebergreifendeGruppe() Then
                         ' With a spanning group the entered count is doubled, so 12 becomes 24.
                         anzahlModule = anzahlModule * 2
                     End If
