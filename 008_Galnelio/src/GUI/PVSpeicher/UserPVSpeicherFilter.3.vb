@@ -68,7 +68,7 @@ Partial Public Class UserPVSpeicherFilter
         Me.cb_FiltervorgabeDatenbank.Items.Clear()
         If datenbankVorhanden Then
             ' Every enum value is listed in declaration order, and ALLE is preselected.
-            For Each aktDatenbank As Datenbank In CType([Enum].GetValues(GetType(Datenbank)), Datenbank())
+            For Each aktDatenbank As Datenbank In CType(System.[Enum].GetValues(GetType(Datenbank)), Datenbank())
                 Me.cb_FiltervorgabeDatenbank.Items.Add(aktDatenbank)
             Next
             Me.cb_FiltervorgabeDatenbank.SelectedItem = Datenbank.ALLE
