@@ -14,7 +14,7 @@ Partial Public Class UserPVSpeicherPraesentation
     Public Function getSavedPictures() As Dictionary(Of String, Bitmap)
         Dim erg As New Dictionary(Of String, Bitmap)
 
-        For Each container In tlpPictureSave.Controls
+        For Each container As System.Windows.Forms.Control In tlpPictureSave.Controls
             Dim i As String = "15554"
             Dim key As String = DirectCast(container, UserpartSavePictureMitVorschau).getBeschreibung()
             ' A description that is already taken gets the counter raised until the combined key
