@@ -36,7 +36,7 @@ Partial Public Class FrmModulverteiler
             ' Label colours and the status only change while pEdit is visible, but the result is
             ' returned either way.
             If Me.pEdit IsNot Nothing AndAlso Me.pEdit.Visible Then
-                Call Me.setStatus(m_toString.getText(""))
+                Call Me.setStatus(m_toString(""))
                 Call Me.setErrorModulBereitsVorhanden()
             End If
         ElseIf Me.pEdit IsNot Nothing AndAlso Me.pEdit.Visible Then
@@ -104,7 +104,7 @@ Partial Public Class FrmModulverteiler
             Me.lab_ModulBezeichnung_extern.ForeColor = Color.Black
         Else
             ' The status is only set on failure and is not reset here on success.
-            Call Me.setStatus(m_toString.getText(""))
+            Call Me.setStatus(m_toString(""))
         End If
         Return istOK
     End Function
