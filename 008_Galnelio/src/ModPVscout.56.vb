@@ -225,7 +225,7 @@ Partial Public Module ModPVscout
     '''<param name="p_OrderDataNameMitPfad">Dateipfad der Daten.</param>
     Public Sub setERPProjektdatenDateipfad(ByVal p_OrderDataNameMitPfad As String)
         ' g_projekt must not be Nothing here, because there is no check.
-        g_projekt.setOrderDataNameMitPfad(p_OrderDataNameMitPfad)
+        g_projekt.OrderDataDateiMitPfad = p_OrderDataNameMitPfad
     End Sub
 
     '''<summary>
@@ -238,8 +238,8 @@ Partial Public Module ModPVscout
     Public Sub checkAndsetERPProjektdatenDateipfad(ByVal p_OrderDataNameMitPfad As String)
         ' VB string comparison treats Nothing and an empty string as equal, so passing "" while
         ' the path is Nothing leaves the project unchanged.
-        If g_projekt.OrderDataNameMitPfad <> p_OrderDataNameMitPfad Then
-            g_projekt.setOrderDataNameMitPfad(p_OrderDataNameMitPfad)
+        If g_projekt.OrderDataDateiMitPfad <> p_OrderDataNameMitPfad Then
+            g_projekt.OrderDataDateiMitPfad = p_OrderDataNameMitPfad
         End If
     End Sub
 

@@ -207,7 +207,7 @@ Partial Public Module ModPVscout
    Private Sub g_dlgMain_DatumsTypFuerAusdruckeChanged(ByVal p_sender As System.Object, ByVal p_DatumsTyp As Object)
       ' These events can arrive while no project is loaded, and then the setting is dropped.
       If g_projekt Is Nothing Then Return
-      g_projekt.DatumsTypFürAusdrucke = p_DatumsTyp
+      g_projekt.DruckeTypDatumFuerAusdrucke = p_DatumsTyp
    End Sub
 
    Private Sub g_dlgMain_eventDruckAuswahlChanged(ByVal p_sender As Object, ByVal p_WasIstZuDrucken As DruckAuswahl.enumWasIstZuDrucken, ByVal p_checked As Boolean)

@@ -127,7 +127,7 @@ Partial Module ModPVscout
     Private Sub g_dlgMain_HandbuchOeffnen(ByVal sender As Object, ByVal e As Object)
         Dim p_Dateiname As String
         'Handbuchpfad holen
-        p_Dateiname = getPfadHandbuch()
+        p_Dateiname = getHandbuchPfadMitDateiName()
         ' Without a configured path nothing is opened and no message is shown.
         If LeerOderNothing(p_Dateiname) Then
             Return
@@ -150,7 +150,7 @@ Partial Module ModPVscout
 
         p0_sprache = Language.Provider.CurrentLanguage.ToString()
 
-        p_Dateiname = getPfadEULA(p0_sprache)
+        p_Dateiname = getPfadEulaMitDateiName(p0_sprache)
 
         If Not LeerOderNothing(p_Dateiname) Then
             Try
@@ -165,11 +165,11 @@ Partial Module ModPVscout
 
     Private Sub g_dlgMain_AufnahmebogenErgaenzungOeffnen(sender As Object, e As Object)
 
-        If Not LeerOderNothing(getPfadAufnahmebogenErgaenzung()) Then
+        If Not LeerOderNothing(getAufnahmebogenErgaenzungPfadMitDateiName()) Then
 
 
             Try
-                System.Diagnostics.Process.Start(getPfadAufnahmebogenErgaenzung())
+                System.Diagnostics.Process.Start(getAufnahmebogenErgaenzungPfadMitDateiName())
             Catch p_expExc As System.ComponentModel.Win32Exception
                 ModMsgBox.MsgBox(p_expExc.Message, MsgBoxStyle.Information, "", 0UI, 0US, 0)
 
@@ -193,11 +193,11 @@ Partial Module ModPVscout
 
     Private Sub g_dlgMain_AufnahmebogenOeffnen(sender As Object, e As Object)
 
-        If Not LeerOderNothing(getPfadAufnahmebogen()) Then
+        If Not LeerOderNothing(getAufnahmebogenPfadMitDateiName()) Then
 
 
             Try
-                System.Diagnostics.Process.Start(getPfadAufnahmebogen())
+                System.Diagnostics.Process.Start(getAufnahmebogenPfadMitDateiName())
             Catch p_expExc As System.ComponentModel.Win32Exception
                 ModMsgBox.MsgBox(p_expExc.Message, MsgBoxStyle.Information, "", 0UI, 0US, 0)
 
