@@ -216,15 +216,15 @@ Partial Public Module ModPVscout
     End Function
 
     Public Sub setUserHersteller()
-        g_projekt.UserHersteller = True
+        g_projekt.BenutzeUserHersteller = True
     End Sub
 
     Public Sub setUserArtikelnummer()
-        g_projekt.UserArtikelnummer = True
+        g_projekt.BenutzeUserArtikelnummer = True
     End Sub
 
     Public Sub setUserBeschreibung()
-        g_projekt.UserBeschreibung = True
+        g_projekt.BenutzeUserBeschreibung = True
     End Sub
 
     Public Function getNurStangenware() As Boolean

@@ -24,9 +24,9 @@ Partial Public Module ModPVscout
         For Each artikel As Galnelio.DbPreise In liste
 
             If artikel.Artikelnummer = p_Artikelnummer Then
-                ' The first match wins, and the Clone result is returned rather than the list
+                ' The first match wins, and the Copy result is returned rather than the list
                 ' entry.
-                Return CType(artikel.Clone(), DbPreise)
+                Return CType(artikel.Copy(), DbPreise)
             End If
 
         Next
@@ -52,7 +52,7 @@ Partial Public Module ModPVscout
         For Each artikel As Verfuegbarkeit In liste
 
             If artikel.Artikelnummer = p_Artikelnummer Then
-                Return CType(artikel.Clone(), Verfuegbarkeit)
+                Return CType(artikel.Copy(), Verfuegbarkeit)
             End If
 
         Next
