@@ -157,7 +157,7 @@ Partial Module ModPVscout
 
         Next
 
-        l_dachinfolist = g_projekt.getDaecherListe().getDachInfoListeMaxAnzahlModule()
+        l_dachinfolist = g_projekt.getDaecher().getDachInfoListeMaxAnzahlModule()
         lp_lastprofil_Data = g_projekt.getLastprofilData()
 
         ' Without storage the chosen systems are dropped. Instead one PvSpeicher is simulated with
