@@ -257,7 +257,7 @@ Partial Public Module ModPVscout
     '''<param name="p_ProjektnameMitPfad"></param>
     Public Sub SetProjektData(ByVal p_ProjektnameMitPfad As String)
         If Not g_projekt Is Nothing Then
-            g_projekt.setName(p_ProjektnameMitPfad)
+            g_projekt.ProjektdateiNameMitPfad = p_ProjektnameMitPfad
 
             ' The project name and the global order-data path both receive the same value. Nothing
             ' happens when g_projekt is Nothing.

@@ -87,19 +87,19 @@ Partial Public Module ModPVscout
 #Region " eigene Seiten "
 
    Public Function getDruckdatenEigeneSeiten() As DruckdatenEigeneSeiten
-      Return g_projekt.getDruckdatenEigeneSeiten
+      Return g_projekt.DruckdatenEigeneSeiten
    End Function
 
    Public Sub setDruckdatenEigeneSeiten(ByVal daten As DruckdatenEigeneSeiten)
-      g_projekt.setDruckdatenEigeneSeiten(daten)
+      g_projekt.DruckdatenEigeneSeiten = daten
    End Sub
 
    Public Function getDruckdatenAkkuDiagramm() As DruckdatenEigeneSeiten
-      Return g_projekt.getDruckdatenAkkuDiagramm
+      Return g_projekt.DruckdatenAkkuDiagramm
    End Function
 
    Public Sub setDruckdatenAkkuDiagramm(ByVal daten As DruckdatenEigeneSeiten)
-      g_projekt.setDruckdatenAkkuDiagramm(daten)
+      g_projekt.DruckdatenAkkuDiagramm = daten
    End Sub
 
 
