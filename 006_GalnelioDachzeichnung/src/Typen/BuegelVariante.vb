@@ -18,4 +18,6 @@ Public Enum BuegelVariante
     doppelt
     linkeSchraube
     rechteSchraube
+    niedrig
+    flachbuegel
 End Enum
