@@ -87,19 +87,19 @@ Partial Public Module ModPVscout
 #Region " eigene Seiten "
 
    Public Function getDruckdatenEigeneSeiten() As DruckdatenEigeneSeiten
-      Return g_projekt.getDruckdatenEigeneSeiten
+      Return g_projekt.DruckdatenEigeneSeiten
    End Function
 
    Public Sub setDruckdatenEigeneSeiten(ByVal daten As DruckdatenEigeneSeiten)
-      g_projekt.setDruckdatenEigeneSeiten(daten)
+      g_projekt.DruckdatenEigeneSeiten = daten
    End Sub
 
    Public Function getDruckdatenAkkuDiagramm() As DruckdatenEigeneSeiten
-      Return g_projekt.getDruckdatenAkkuDiagramm
+      Return g_projekt.DruckdatenAkkuDiagramm
    End Function
 
    Public Sub setDruckdatenAkkuDiagramm(ByVal daten As DruckdatenEigeneSeiten)
-      g_projekt.setDruckdatenAkkuDiagramm(daten)
+      g_projekt.DruckdatenAkkuDiagramm = daten
    End Sub
 
 
@@ -207,7 +207,7 @@ Partial Public Module ModPVscout
    Private Sub g_dlgMain_DatumsTypFuerAusdruckeChanged(ByVal p_sender As System.Object, ByVal p_DatumsTyp As Object)
       ' These events can arrive while no project is loaded, and then the setting is dropped.
       If g_projekt Is Nothing Then Return
-      g_projekt.DatumsTypFürAusdrucke = p_DatumsTyp
+      g_projekt.DruckeTypDatumFuerAusdrucke = p_DatumsTyp
    End Sub
 
    Private Sub g_dlgMain_eventDruckAuswahlChanged(ByVal p_sender As Object, ByVal p_WasIstZuDrucken As DruckAuswahl.enumWasIstZuDrucken, ByVal p_checked As Boolean)
