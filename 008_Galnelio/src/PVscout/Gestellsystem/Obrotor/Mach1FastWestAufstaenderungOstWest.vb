@@ -277,6 +277,20 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
         Me.m_AufstaenderungWinkel = p_Aufstaenderungswinkel
 
     End Sub
+
+    ''' <summary>
+    ''' Kopie des übergebenen Gestellsystems (Copy)
+    ''' </summary>
+    Public Sub New(ByVal p_Original As Mach1FastWestAufstaenderungOstWest)
+        Me.New(p_Original.Modul, p_Original.Winddruck_kN_pro_m2, p_Original.SchneelastAmBoden_kN_pro_m2, p_Original.Dachneigung_Grad, _
+               p_Original.HoeheAttikaNord_mm, p_Original.HoeheAttikaSued_mm, p_Original.HoeheAttikaWest_mm, p_Original.HoeheAttikaOst_mm, _
+               p_Original.OptionBSMA, p_Original.OptionKabelklemmen, p_Original.OptionErdung, 0, p_Original.m_SonnenEinfallswinkel_Grad, _
+               p_Original.TempStueckliste, p_Original.TempStuecklisteKostenpflichtig, p_Original.ReihenverbinderGeschraubt, _
+               p_Original.AnzahlBiegeWerkzeuge, p_Original.ReihenTeilung, p_Original.SteinGroessePrimaer, p_Original.SteinGroesseSekondaer, _
+               p_Original.Befestigungsart, p_Original.ModultraegerVormontiert)
+        Me.m_AufstaenderungWinkel = p_Original.m_AufstaenderungWinkel
+        Me.m_BreiteRevisionsgang_mm = p_Original.m_BreiteRevisionsgang_mm
+    End Sub
 #End Region
 
 #Region "Methoden"
