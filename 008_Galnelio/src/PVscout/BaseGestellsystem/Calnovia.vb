@@ -238,11 +238,11 @@ Namespace PVscout.BaseGestellsystem
 
                             Case c_XML_ASSEMBLYANDNAMESPACENAME
 
-                                assemblyAndNamespaceName = reader.GetAttribute("Type")
+                                assemblyAndNamespaceName = reader.GetAttribute("Typ")
 
                                 assemblyAndNamespaceType = Type.GetType(assemblyAndNamespaceName)
 
-                                ' The Type attribute picks the class to create. It is instantiated
+                                ' The Typ attribute picks the class to create. It is instantiated
                                 ' only if it is a concrete class implementing IGestellsystem.
                                 ' CreateInstance with no arguments needs a public parameterless
                                 ' constructor. Any other type has its whole subtree skipped so the

@@ -171,10 +171,10 @@ Namespace PVscout.BaseGestellsystem
             If TypeOf iGestellsystem Is PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest Then
 
                 Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST
-                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).SystemSonneneinfallswinkel
+                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).Sonneneinfallswinkwel_Grad
                 ' CInt rounds to the nearest integer, with halves going to even, so 12.5 becomes
                 ' 12.
-                Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).AufstaenderungsWinkel)
+                Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest).Aufstaenderungswinkel_Grad)
 
             ElseIf TypeOf iGestellsystem Is PVscout.Gestellsystem.Obrotor.Trapez Then
 
@@ -189,8 +189,8 @@ Namespace PVscout.BaseGestellsystem
                 ' Any other BasisGestellObrotor is treated as the south Mach1 system. The casts
                 ' below throw unless it is a Mach1SuedAufstaenderung.
                 Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
-                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).SystemSonneneinfallswinkel
-                Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).AufstaenderungsWinkel)
+                Me.Sonneneinfallswinkel_Grad = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).Sonneneinfallswinkwel_Grad
+                Me.m_AufstaenderungsWinkel = CInt(CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung).Aufstaenderungswinkel_Grad)
 
             End If
 

@@ -19,6 +19,9 @@ Namespace PVscout.Gestellsystem.elmenia
             MyBase.New(p_Vorlage)
             m_AufstaenderungsWinkel = p_Vorlage.m_AufstaenderungsWinkel
             m_BautenschutzAlu = p_Vorlage.m_BautenschutzAlu
+            m_SonnenEinfallswinkel_Grad = p_Vorlage.m_SonnenEinfallswinkel_Grad
+            m_Verschattungswickel_Grad = p_Vorlage.m_Verschattungswickel_Grad
+            m_Reihenabstand_m = p_Vorlage.m_Reihenabstand_m
         End Sub
 
         Private m_AufstaenderungsWinkel As Integer
