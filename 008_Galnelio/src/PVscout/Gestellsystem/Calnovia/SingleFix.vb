@@ -620,7 +620,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements IEindimensionalesGestellsystem.SchienenbreiteEindimensonal_m
+        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return c_SCHIENENBREITEEINDIMENSIONAL
             End Get

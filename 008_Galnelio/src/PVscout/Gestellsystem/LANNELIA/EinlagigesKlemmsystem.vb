@@ -181,7 +181,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
         ''' The overhang is 30% of the module width. Example: 1.0 m gives 0.3 m. The Boolean is
         ''' passed as the upright flag and is True for every roof except purlin roofs.
         ''' </summary>
-        Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Kragarm_m
+        Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 Dim AuskragungEinhalten As Boolean
                 Dim Dachkonstruktionstyp As Dachkonstruktion = CType(Dachkonstruktion, Dachkonstruktion)
@@ -230,7 +230,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
             End Get
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Schienenbreite_m
+        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0.1D
             End Get

@@ -98,7 +98,7 @@ Namespace PVscout.Gestellsystem.Minovio
         Private Const c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M As Decimal = 0.33D
 
         ''' <summary> Hoehe der effektiven Modulabmessung gemäß Ausrichtung in m. </summary>
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' This is derived from ModulAbmessungEffektiv_m, so overriding that property also
                 ' changes this result.

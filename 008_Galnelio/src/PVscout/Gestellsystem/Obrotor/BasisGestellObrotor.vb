@@ -244,7 +244,7 @@ Namespace PVscout.Gestellsystem.Obrotor
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' Equals the effective module height: upright it is the module length, otherwise
                 ' its width. For example, Laenge_mm 1650 gives 1.65 upright.

@@ -150,7 +150,7 @@ Public MustInherit Class BasisGestellRallaTix
     End Property
 
     'Für die Darstellung im CAD
-    Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze_m
+    Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze
         Get
             ' Pitch between rows equals the effective module height, so no gap is added between
             ' module tips.

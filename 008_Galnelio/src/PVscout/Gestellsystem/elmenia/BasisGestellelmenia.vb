@@ -221,7 +221,7 @@ Namespace PVscout.Gestellsystem.elmenia
 
         Public MustOverride Function Copy() As Object Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Copy
 
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze_m
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' The tip-to-tip distance equals the effective module height, with no gap added.
                 Return CType(ModulAbmessungEffektiv_m(p_Hochkant).Height, Decimal)

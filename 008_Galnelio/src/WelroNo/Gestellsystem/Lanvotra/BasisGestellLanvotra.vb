@@ -174,7 +174,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ## Property
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze_m
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' The row pitch equals the effective module height, so rows touch unless a derived
                 ' class overrides this.

@@ -171,7 +171,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' Uses the height of the effective module size, so it follows the same upright/landscape
 		''' swap as getModulHoehe_m.
 		''' </summary>
-		Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal
+		Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
 			Get
 				Return CDec(Me.ModulAbmessungEffektiv_m(p_Hochkant).Height)
 			End Get
