@@ -236,7 +236,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
         ''' <summary>Gibt den maximalen Mittenabstand des ersten Einlagigen Gestellsystems in Meter zurück, welche für statischen Berechnungen benötigt wird.</summary>
         ''' <returns>Der maximale Abstand des Einlagigen Gestellsystems in Meter, welcher für statische Berechnungen benötigt wird.</returns>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The table is looked up by roof pitch, module height for the chosen orientation,
                 ' wind pressure and ground snow load.

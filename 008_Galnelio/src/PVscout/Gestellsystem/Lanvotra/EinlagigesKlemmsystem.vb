@@ -206,7 +206,7 @@ Partial Public Class EinlagigesKlemmsystem
     ''' The extra spacing and direction arguments are ignored. This gives the same result as the
     ''' single-argument overload.
     ''' </summary>
-    ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+    ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
         Get
             Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
         End Get

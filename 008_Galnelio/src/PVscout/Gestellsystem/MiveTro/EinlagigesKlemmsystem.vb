@@ -188,7 +188,7 @@ Namespace PVscout.Gestellsystem.MiveTro
         ''' Gets the maximaler befestigungs mittelabstand erste dimension m.
         ''' </summary>
         ''' <value>The maximaler befestigungs mittelabstand erste dimension m.</value>
-        Public Overloads ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public Overloads ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The load table is looked up by roof pitch, module height in the chosen
                 ' orientation, wind pressure and ground snow load.

@@ -197,7 +197,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The static table is looked up by roof pitch, module height in the chosen
                 ' orientation, wind pressure and ground snow load.
@@ -208,7 +208,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The maximum roof hook distance and its direction are ignored; the result equals
                 ' the one-argument overload.

@@ -123,7 +123,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The allowed fastener spacing for the module rails comes from their load table
                 ' for roof pitch, module height, wind pressure and ground snow load.
@@ -132,7 +132,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
             End Get
@@ -163,7 +163,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 ' Same lookup as for the first dimension, but from the base-rail load table.
                 Dim abstand As Decimal = Me.GrundTraegerschienentyp.StatikWerteTabelle.getTabellenwert(Me.Dachneigung_Grad, Me.getModulHoehe_m(p_Hochkant), Me.Winddruck_kN_pro_m2, Me.SchneelastAmBoden_kN_pro_m2)
@@ -171,7 +171,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant)
             End Get
