@@ -227,7 +227,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "KragarmEindimensional_m"
 
-    Public ReadOnly Property KragarmEindimensional_m() As Decimal
+    Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             ' Purlin roofs use the landscape spacing for the overhang; every other roof
             ' construction uses portrait.
@@ -275,7 +275,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "Maximale_Schienenlänge_m"
 
-    Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal
+    Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
         Get
             Return c_MAX_SCHIENENLAENGE_M
         End Get
@@ -307,7 +307,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "Schiene"
 
-    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal
+    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
         Get
             Return c_SCHIENENBREITEEINDIMENSIONAL
         End Get

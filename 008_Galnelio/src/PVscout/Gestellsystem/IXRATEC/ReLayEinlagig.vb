@@ -226,7 +226,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             End Set
         End Property
 
-        Public ReadOnly Property KragarmEindimensional_m As Decimal
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' This is a fixed value and does not scale with the module, unlike
                 ' getAuskragung_m.

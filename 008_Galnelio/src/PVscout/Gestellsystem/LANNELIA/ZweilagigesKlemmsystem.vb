@@ -222,7 +222,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 		''' <summary>
 		''' Freier Kragarm zwischen Befestigungspunkt und Ende eines Gestellelements, in Meter (Flachdachkonstruktion - zweidimensional)
 		''' </summary>
-		Public ReadOnly Property KragarmZweidimensional_m As Decimal
+		Public ReadOnly Property KragarmZweidimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.KragarmZweidimensional_m
 			Get
 
 				Return CDec(getAuskragungKragarmZweidimensional_m(True))

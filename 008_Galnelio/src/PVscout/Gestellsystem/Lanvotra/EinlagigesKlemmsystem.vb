@@ -176,7 +176,7 @@ Partial Public Class EinlagigesKlemmsystem
         Return getModulBreite_m(p_Hochkant) * 0.3
     End Function
 
-    ReadOnly Property KragarmEindimensional_m As Decimal
+    ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             Dim Kurzerabstand As Boolean = True
             ' The flag is passed as the orientation to getAuskragung_m. Only purlin roofs use
@@ -212,7 +212,7 @@ Partial Public Class EinlagigesKlemmsystem
         End Get
     End Property
 
-    ReadOnly Property MaximaleSchienenlaenge_m() As Decimal
+    ReadOnly Property MaximaleSchienenlaenge_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
         Get
             Return (c_MAX_SCHIENENLAENGE_M)
         End Get

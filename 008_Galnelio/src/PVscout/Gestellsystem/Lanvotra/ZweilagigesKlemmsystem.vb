@@ -192,7 +192,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Get
     End Property
 
-    Public Overloads ReadOnly Property SchienenbreiteZweindimensional_m() As Decimal
+    Public Overloads ReadOnly Property SchienenbreiteZweindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.SchienenbreiteZweindimensional_m
         Get
             Return 0.1
         End Get

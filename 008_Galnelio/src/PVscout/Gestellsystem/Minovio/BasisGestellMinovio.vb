@@ -110,7 +110,7 @@ Namespace PVscout.Gestellsystem.Minovio
 
 
         ''' <summary> Aufstaenderungswinkel der Module in Grad. </summary>
-        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As Decimal
+        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 ' A value of 0 degrees means the modules lie in the roof plane. Subclasses with
                 ' tilted modules override this.
@@ -120,7 +120,7 @@ Namespace PVscout.Gestellsystem.Minovio
 
 
         ''' <summary> Standard-Mindestabstand von Module-Rand zu Module-Rand. </summary>
-        Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal
+        Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
             Get
                 ' The horizontal and vertical minimums share the same 0.33 m constant.
                 Return BasisGestellMinovio.c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
@@ -129,7 +129,7 @@ Namespace PVscout.Gestellsystem.Minovio
 
 
         ''' <summary> Standard-Mindestabstand von Module-Rand zu Module-Rand. </summary>
-        Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal
+        Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandVertikal_m
             Get
                 Return BasisGestellMinovio.c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
             End Get
@@ -152,7 +152,7 @@ Namespace PVscout.Gestellsystem.Minovio
 
 
         ''' <summary> Die Abmessung der Befestigungsmittel </summary>
-        Public Overridable ReadOnly Property Befestigungsmittelabmessung_m() As System.Drawing.SizeF
+        Public Overridable ReadOnly Property Befestigungsmittelabmessung_m() As System.Drawing.SizeF Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Befestigungsmittelabmessung_m
             Get
                 ' These 0.1 m values equal the constants c_BEFESTIGUNGSSMITTEL_BREITE_M and
                 ' c_BEFESTIGUNGSSMITTEL_HOEHE_M but do not use them. Changing the constants does

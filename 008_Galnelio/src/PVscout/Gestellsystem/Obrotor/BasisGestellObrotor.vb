@@ -279,7 +279,7 @@ Namespace PVscout.Gestellsystem.Obrotor
         ''' <summary>
         ''' The base system reports 0; subclasses can override it.
         ''' </summary>
-        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad As Decimal
+        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 Return CDec(0)
             End Get

@@ -111,7 +111,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Get
     End Property
 
-    Public ReadOnly Property KragarmEindimensional_m As Decimal
+    Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
 
         Get
             Return Me.getAuskragungKragarmEindimensional_m(True)
@@ -160,7 +160,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Get
     End Property
 
-    Public ReadOnly Property KragarmZweidimensional_m As Decimal
+    Public ReadOnly Property KragarmZweidimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.KragarmZweidimensional_m
 
         Get
             Return Me.getAuskragungKragarmZweidimensional_m(True)

@@ -570,7 +570,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             Return Nothing
         End Function
 
-        Public Function GetSchema() As System.Xml.Schema.XmlSchema
+        Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements System.Xml.Serialization.IXmlSerializable.GetSchema
             Return Nothing
         End Function
 
@@ -905,7 +905,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
         ''' are only written to the console, so properties read before the error keep their new
         ''' values.
         ''' </summary>
-        Public Overridable Sub ReadXml(ByVal reader As System.Xml.XmlReader)
+        Public Overridable Sub ReadXml(ByVal reader As System.Xml.XmlReader) Implements System.Xml.Serialization.IXmlSerializable.ReadXml
             Dim p_verbandname As String
 
             Try
@@ -935,7 +935,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
         ''' because reading dispatches by name. Nothing-valued objects are left out, so reading such
         ''' a file keeps the current values for them. XmlConvert writes invariant format.
         ''' </summary>
-        Public Overridable Sub WriteXml(ByVal writer As System.Xml.XmlWriter)
+        Public Overridable Sub WriteXml(ByVal writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
 
             writer.WriteElementString(c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2, System.Xml.XmlConvert.ToString(Me.Winddruck_kN_pro_m2))
             writer.WriteElementString(c_XML_ELEMENT_SCHNEELASTAMBODEN_KN_PRO_M2, System.Xml.XmlConvert.ToString(Me.SchneelastAmBoden_kN_pro_m2))

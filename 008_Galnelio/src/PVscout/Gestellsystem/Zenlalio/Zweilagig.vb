@@ -116,7 +116,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
 #End Region
 
 #Region "Konstanten"
-        Public ReadOnly Property KragarmEindimensional_m As Decimal
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' Always the overhang for upright modules.
                 Return CDec(Me.getAuskragungKragarmEindimensional_m(True))
@@ -138,13 +138,13 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal
+        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 Return c_MAX_SCHIENENLAENGE_M
             End Get
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal
+        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0.1D
             End Get
@@ -156,7 +156,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property KragarmZweidimensional_m As Decimal
+        Public ReadOnly Property KragarmZweidimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.KragarmZweidimensional_m
             Get
                 ' Always the overhang for upright modules, taken from the module length.
                 Return CDec(Me.getAuskragungKragarmZweidimensional_m(True))

@@ -236,7 +236,7 @@ Partial Public Class Einlagig
     ''' <summary>
     ''' Auskraglänge im Freifeld
     ''' </summary>
-    Public ReadOnly Property KragarmEindimensional_m() As Decimal
+    Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             Return 0.5
         End Get
@@ -270,7 +270,7 @@ Partial Public Class Einlagig
     ''' <summary>
     ''' Die Schienenbreite
     ''' </summary>
-    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal
+    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
         Get
             Return 0.1
         End Get

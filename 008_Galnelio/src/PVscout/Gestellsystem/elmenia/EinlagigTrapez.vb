@@ -178,7 +178,7 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property KragarmEindimensional_m As Decimal
+    Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             Return 0.5
         End Get
@@ -196,13 +196,13 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal
+    Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
         Get
             Return 20
         End Get
     End Property
 
-    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal
+    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
         Get
             Return 0.1
         End Get

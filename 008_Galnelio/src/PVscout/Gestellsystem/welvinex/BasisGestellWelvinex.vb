@@ -735,7 +735,7 @@ Namespace PVscout.Gestellsystem.welvinex
         ''' <summary>
         ''' Returns False unless a derived class adds placement.
         ''' </summary>
-        Public Overridable Function platziereModule(ByVal addModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef roofElemente As Object) As Boolean
+        Public Overridable Function platziereModule(ByVal addModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.platziereModule
             Return False
         End Function
 

@@ -139,7 +139,7 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return Me.getHakenProQm()
             End Get
         End Property
-        Public ReadOnly Property KragarmEindimensional_m As Decimal
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' Both overhang limits return the minimum rail length of 0.3 m.
                 Return c_MIN_SCHIENENLAENGE_M

@@ -846,13 +846,13 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Function GetSchema() As XmlSchema
+        Public Function GetSchema() As XmlSchema Implements System.Xml.Serialization.IXmlSerializable.GetSchema
             Return Nothing
         End Function
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Overridable Sub ReadXml(reader As System.Xml.XmlReader)
+        Public Overridable Sub ReadXml(reader As System.Xml.XmlReader) Implements System.Xml.Serialization.IXmlSerializable.ReadXml
             Try
 
                 ' An empty element is consumed and the settings keep their current values.
@@ -971,7 +971,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Overridable Sub WriteXml(writer As System.Xml.XmlWriter)
+        Public Overridable Sub WriteXml(writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
 
             ' Elements are written in a different order than they are matched on read. Reading
             ' dispatches by name, so their order does not matter.

@@ -186,7 +186,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' <summary>
 		''' Gibt den Abstand vom Befestigungsmittel zur Außenkante des Moduls zurück
 		''' </summary>
-		Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal
+		Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
 			Get
 				Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
 			End Get
@@ -195,7 +195,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' <summary>
 		''' Gibt den Abstand vom Befestigungsmittel zur Außenkante des Moduls zurück
 		''' </summary>
-		Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal
+		Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandVertikal_m
 			Get
 				Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
 			End Get
