@@ -258,7 +258,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
         Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m( _
             ByVal p_Hochkant As Boolean, _
             ByVal p_MaxDKAbstand_m As Decimal, _
-            ByVal p_DK_Vertikal As Boolean) As Decimal
+            ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
 
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)

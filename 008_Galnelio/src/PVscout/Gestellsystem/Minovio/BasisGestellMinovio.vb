@@ -138,7 +138,7 @@ Namespace PVscout.Gestellsystem.Minovio
 
         ''' <summary> Modulabmessungen wie sie oberirdisch wirken. </summary>
         Public Overridable ReadOnly Property ModulAbmessungEffektiv_m( _
-            ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
+            ByVal p_Hochkant As Boolean) As System.Drawing.SizeF Implements Galnelio.Interface.Gestellsystem.IGestellsystem.ModulAbmessungEffektiv_m
             Get
                 ' The Decimal sizes are narrowed to Single in SizeF, so 1.65 m is held as the
                 ' nearest float value.

@@ -138,7 +138,7 @@ Namespace PVscout.Gestellsystem.MiveTro
         ''' The result depends only on p_Hochkant and matches the single-argument form.
         ''' </summary>
         Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean,
-                                       ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+                                       ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 Dim maxDK As Decimal
                 maxDK = Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)

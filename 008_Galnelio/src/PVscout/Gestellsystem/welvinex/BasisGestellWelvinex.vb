@@ -740,7 +740,7 @@ Namespace PVscout.Gestellsystem.welvinex
         End Function
 
         Public Overridable Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, _
-                                ByVal roofElemente As Object) As Boolean
+                                ByVal roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.addModul
             Return False
         End Function
 
