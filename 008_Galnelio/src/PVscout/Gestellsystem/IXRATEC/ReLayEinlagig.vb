@@ -226,7 +226,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             End Set
         End Property
 
-        Public ReadOnly Property KragarmEindimensional_m As Decimal
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' This is a fixed value and does not scale with the module, unlike
                 ' getAuskragung_m.
@@ -236,7 +236,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
         ''' <summary>Gibt den maximalen Mittenabstand des ersten Einlagigen Gestellsystems in Meter zurück, welche für statischen Berechnungen benötigt wird.</summary>
         ''' <returns>Der maximale Abstand des Einlagigen Gestellsystems in Meter, welcher für statische Berechnungen benötigt wird.</returns>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The table is looked up by roof pitch, module height for the chosen orientation,
                 ' wind pressure and ground snow load.
@@ -258,7 +258,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
         Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m( _
             ByVal p_Hochkant As Boolean, _
             ByVal p_MaxDKAbstand_m As Decimal, _
-            ByVal p_DK_Vertikal As Boolean) As Decimal
+            ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
 
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)

@@ -176,7 +176,7 @@ Partial Public Class EinlagigesKlemmsystem
         Return getModulBreite_m(p_Hochkant) * 0.3
     End Function
 
-    ReadOnly Property KragarmEindimensional_m As Decimal
+    ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             Dim Kurzerabstand As Boolean = True
             ' The flag is passed as the orientation to getAuskragung_m. Only purlin roofs use
@@ -206,13 +206,13 @@ Partial Public Class EinlagigesKlemmsystem
     ''' The extra spacing and direction arguments are ignored. This gives the same result as the
     ''' single-argument overload.
     ''' </summary>
-    ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+    ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
         Get
             Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
         End Get
     End Property
 
-    ReadOnly Property MaximaleSchienenlaenge_m() As Decimal
+    ReadOnly Property MaximaleSchienenlaenge_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
         Get
             Return (c_MAX_SCHIENENLAENGE_M)
         End Get

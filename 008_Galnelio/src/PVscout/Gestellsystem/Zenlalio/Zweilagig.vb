@@ -116,14 +116,14 @@ Namespace PVscout.Gestellsystem.Zenlalio
 #End Region
 
 #Region "Konstanten"
-        Public ReadOnly Property KragarmEindimensional_m As Decimal
+        Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' Always the overhang for upright modules.
                 Return CDec(Me.getAuskragungKragarmEindimensional_m(True))
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The allowed fastener spacing for the module rails comes from their load table
                 ' for roof pitch, module height, wind pressure and ground snow load.
@@ -132,19 +132,19 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
             End Get
         End Property
 
-        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal
+        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 Return c_MAX_SCHIENENLAENGE_M
             End Get
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal
+        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0.1D
             End Get
@@ -156,14 +156,14 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property KragarmZweidimensional_m As Decimal
+        Public ReadOnly Property KragarmZweidimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.KragarmZweidimensional_m
             Get
                 ' Always the overhang for upright modules, taken from the module length.
                 Return CDec(Me.getAuskragungKragarmZweidimensional_m(True))
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 ' Same lookup as for the first dimension, but from the base-rail load table.
                 Dim abstand As Decimal = Me.GrundTraegerschienentyp.StatikWerteTabelle.getTabellenwert(Me.Dachneigung_Grad, Me.getModulHoehe_m(p_Hochkant), Me.Winddruck_kN_pro_m2, Me.SchneelastAmBoden_kN_pro_m2)
@@ -171,7 +171,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant As Boolean, p_MaxDKAbstand_m As Decimal, p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandZweiteDimension_m(p_Hochkant)
             End Get

@@ -178,13 +178,13 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property KragarmEindimensional_m As Decimal
+    Public ReadOnly Property KragarmEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
         Get
             Return 0.5
         End Get
     End Property
 
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
         Get
             Return 0.5
         End Get
@@ -196,13 +196,13 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal
+    Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
         Get
             Return 20
         End Get
     End Property
 
-    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal
+    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
         Get
             Return 0.1
         End Get

@@ -735,12 +735,12 @@ Namespace PVscout.Gestellsystem.welvinex
         ''' <summary>
         ''' Returns False unless a derived class adds placement.
         ''' </summary>
-        Public Overridable Function platziereModule(ByVal addModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef roofElemente As Object) As Boolean
+        Public Overridable Function platziereModule(ByVal addModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.platziereModule
             Return False
         End Function
 
         Public Overridable Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, _
-                                ByVal roofElemente As Object) As Boolean
+                                ByVal roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.addModul
             Return False
         End Function
 

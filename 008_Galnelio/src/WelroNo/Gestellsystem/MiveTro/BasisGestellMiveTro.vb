@@ -171,7 +171,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' Uses the height of the effective module size, so it follows the same upright/landscape
 		''' swap as getModulHoehe_m.
 		''' </summary>
-		Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal
+		Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
 			Get
 				Return CDec(Me.ModulAbmessungEffektiv_m(p_Hochkant).Height)
 			End Get
@@ -186,7 +186,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' <summary>
 		''' Gibt den Abstand vom Befestigungsmittel zur Außenkante des Moduls zurück
 		''' </summary>
-		Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal
+		Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
 			Get
 				Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
 			End Get
@@ -195,7 +195,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' <summary>
 		''' Gibt den Abstand vom Befestigungsmittel zur Außenkante des Moduls zurück
 		''' </summary>
-		Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal
+		Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandVertikal_m
 			Get
 				Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
 			End Get
