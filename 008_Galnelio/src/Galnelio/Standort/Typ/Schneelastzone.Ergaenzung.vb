@@ -2,6 +2,11 @@ Namespace Galnelio.Standort.Typ
 
     Partial Public Class Schneelastzone
 
+        ''' <summary>Leere Zone, die ReadXml füllt; -1: noch kein Wert (wie Windlastzone).</summary>
+        Public Sub New()
+            m_Value = -1
+        End Sub
+
         ''' <summary>Kopie mit Textschlüssel und Wert des Originals.</summary>
         Public Sub New(ByVal p_Schneelastzone As Schneelastzone)
             m_TextKey = p_Schneelastzone.m_TextKey
