@@ -62,9 +62,9 @@ Partial Public Class FrmAnsprechpartner
 	End Sub
 
 	Private Sub initListViews()
-		initListView(Me.lvAnsprechpartner)
-		initListView(Me.lvImportExport)
-		initListView(Me.lvCopy)
+		initListView(Me.lsvAnsprechpartner)
+		initListView(Me.lsvImportExport)
+		initListView(Me.lsvCopy)
 	End Sub
 
 	Private Sub initListView(ByVal p_listView As Galnelio.Controls.ListView)
@@ -103,9 +103,9 @@ Partial Public Class FrmAnsprechpartner
 #Region "private functions"
 
 	Private Sub fillListViews()
-		fillListView(Me.lvAnsprechpartner)
-		fillListView(Me.lvImportExport)
-		fillListView(Me.lvCopy)
+		fillListView(Me.lsvAnsprechpartner)
+		fillListView(Me.lsvImportExport)
+		fillListView(Me.lsvCopy)
 	End Sub
 
 	Private Sub fillListView(ByVal p_listView As Galnelio.Controls.ListView)

@@ -518,6 +518,30 @@ Partial Public Module ModPVscout
         Return p_System.GsysArt
     End Function
 
+    ''' <summary>Das Gestellsystem (die Berechnung) des Gestellsystems eines Dachs; ohne Dach oder System Nothing.</summary>
+    Private Function GetAktivesGestellsystem(ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung) As Galnelio.Interface.Gestellsystem.IGestellsystem
+        If p_Dach Is Nothing OrElse p_Dach.BaseGestellsystem Is Nothing Then Return Nothing
+        Return p_Dach.BaseGestellsystem.IGestellsystem
+    End Function
+
+    ''' <summary>Typ und Variante eines Velterex-Gestells: seine Gestellsystemart und die Gestellsystemart auf dem Dach.</summary>
+    Private Function GetVelterexTyp(ByVal p_System As PVscout.BaseGestellsystem.Velterex) As Global.Ixdalio.Typ.GestellsystemArt
+        Return p_System.Gestellsystemart
+    End Function
+
+    Private Function GetVelterexVariante(ByVal p_System As PVscout.BaseGestellsystem.Velterex) As Global.Ixdalio.Typ.GestellsystemArt
+        Return p_System.GestellsystemArtAufDach
+    End Function
+
+    Private Function SindVerschieden(ByVal p_A As Global.Ixdalio.Typ.GestellsystemArt, ByVal p_B As Global.Ixdalio.Typ.GestellsystemArt) As Boolean
+        Return p_A <> p_B
+    End Function
+
+    ''' <summary>Ob bei Garleren die Anzahl der Modulbügel von Hand gesetzt ist.</summary>
+    Private Function HatManuelleModulbuegel(ByVal p_Garleren As PVscout.Gestellsystem.Welvotia.Garleren) As Boolean
+        Return p_Garleren.ManuelleanzahlModulbuegel
+    End Function
+
 #End Region
 
 End Module
