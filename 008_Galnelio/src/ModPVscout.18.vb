@@ -26,7 +26,7 @@ Partial Module ModPVscout
             r_Anlagengroesse = 0
             ' r_Anlagengroesse is updated roof by roof, so an exception keeps the partial sum
             ' reached so far.
-            For Each zeichnung In getDaecher()
+            For Each zeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung In getDaecher()
                 If zeichnung.GetPVModulglobal() IsNot Nothing Then
                     ' Each roof adds its module count times getModulleistung divided by 1000; 20
                     ' modules at 400 add 8. Roofs without a global module add nothing.
@@ -182,7 +182,7 @@ Partial Module ModPVscout
 
             Dim nr As Integer = 0
             If (g_projekt IsNot Nothing) AndAlso (g_projekt.getDaecher.Count > 0) Then
-                For Each zeichnung In g_projekt.getDaecher
+                For Each zeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung In g_projekt.getDaecher
                     If (zeichnung Is Nothing) Then
                         Continue For
                     End If
