@@ -31,6 +31,9 @@ Partial Public Module ModPVscout
     Public g_SettingsApplication As Galnelio.Settings
 
     Friend g_projekt As Projekt
+    ' Die DachID des Dachs, das die Generatoransicht zeigt, und des in der Moduluebersicht gewaehlten Dachs.
+    Friend g_AktuelleDachID As Integer
+    Friend g_selectedDachID As Integer
 #Region "Main Subs"
     ''' <summary>
     ''' Benutztes Ausgabefenster:  erstellung ausgabefenster bei programmstart
