@@ -63,7 +63,7 @@ Partial Public Class UserGestellsystemCalnovia
 
             If Me.cmbStuetze.Enabled Then
                 l_IGestell.Stuetze = CType(Me.cmbStuetze.Value, Calnovia.Artikel.Stuetze)
-                l_IGestell.Anstellwinkel = CInt(Me.uneAnstellwinkel.Value)
+                l_IGestell.Anstellwinkel_grad = CInt(Me.uneAnstellwinkel.Value)
                 ' Row spacing is also taken further down whenever the form's spacing editor is
                 ' enabled, independent of the support combo.
                 l_IGestell.Reihenabstand = CInt(Me.Parent.uneReihenabstand.Value)
@@ -157,42 +157,42 @@ Partial Public Class UserGestellsystemCalnovia
 
             If CType(Me.cmbGestellsystem.Value, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID Then
                 If Me.rbAluGrid10.Checked Then
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 ElseIf Me.rbAluGrid15.Checked Then
-                    l_IGestell.Anstellwinkel = 15
+                    l_IGestell.Anstellwinkel_grad = 15
                 Else
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 End If
                 l_IGestell.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.AluGrid, Galnelio.Typ.Gestellsystem), l_Modul, l_Windlast, l_Schnee_Dach, l_Dachneigung, l_modulNeigungMatrix, CType(l_Dachdatensatz.Typ, Galnelio.Typ.Dachkonstruktion), False, l_Dachdatensatz.Ausrichtung, Nothing)
 
             ElseIf CType(Me.cmbGestellsystem.Value, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS Then
                 If Me.rbAluGrid10.Checked Then
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 ElseIf Me.rbAluGrid15.Checked Then
-                    l_IGestell.Anstellwinkel = 15
+                    l_IGestell.Anstellwinkel_grad = 15
                 Else
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 End If
                 l_IGestell.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.AluGridPlus, Galnelio.Typ.Gestellsystem), l_Modul, l_Windlast, l_Schnee_Dach, l_Dachneigung, l_modulNeigungMatrix, CType(l_Dachdatensatz.Typ, Galnelio.Typ.Dachkonstruktion), False, l_Dachdatensatz.Ausrichtung, Nothing)
 
             ElseIf CType(Me.cmbGestellsystem.Value, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100 Then
                 ' The AluGrid100 variants have their own pair of angle radio buttons.
                 If Me.rbAluGrid100_10.Checked Then
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 ElseIf Me.rbAluGrid100_15.Checked Then
-                    l_IGestell.Anstellwinkel = 15
+                    l_IGestell.Anstellwinkel_grad = 15
                 Else
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 End If
                 l_IGestell.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.AluGrid100, Galnelio.Typ.Gestellsystem), l_Modul, l_Windlast, l_Schnee_Dach, l_Dachneigung, l_modulNeigungMatrix, CType(l_Dachdatensatz.Typ, Galnelio.Typ.Dachkonstruktion), False, l_Dachdatensatz.Ausrichtung, Nothing)
 
             ElseIf CType(Me.cmbGestellsystem.Value, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS Then
                 If Me.rbAluGrid100_10.Checked Then
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 ElseIf Me.rbAluGrid100_15.Checked Then
-                    l_IGestell.Anstellwinkel = 15
+                    l_IGestell.Anstellwinkel_grad = 15
                 Else
-                    l_IGestell.Anstellwinkel = 10
+                    l_IGestell.Anstellwinkel_grad = 10
                 End If
                 l_IGestell.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.AluGrid100Plus, Galnelio.Typ.Gestellsystem), l_Modul, l_Windlast, l_Schnee_Dach, l_Dachneigung, l_modulNeigungMatrix, CType(l_Dachdatensatz.Typ, Galnelio.Typ.Dachkonstruktion), False, l_Dachdatensatz.Ausrichtung, Nothing)
 

@@ -40,7 +40,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 	''' <returns>Maximale Anzahl Module, 0 wenn keine Längen berechnet wurden</returns>
 	Private Function getAnzahlZuSenderDks() As Integer
 		Dim aktuellesProjekt As Projekt = CType(Me.ParentForm, FrmGestellsystem).Projekt
-		Dim datenDach As PVscout.Dachzeichnung.DatenDachzeichnung = CType(getDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+		Dim datenDach As PVscout.Dachzeichnung.DatenDachzeichnung = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
 		Dim schneeWindLastNachNorm As Tuple(Of Decimal, Decimal) = _
 			Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(aktuellesProjekt, datenDach)
@@ -149,7 +149,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 			Return
 		End If
 		' Modulraster in metres times the Belegung count, e.g. 170 cm and Anzahl 2 give 3.4 m.
-		staenderAuszugVersatz = CDbl(getDatenDachzeichnung().Modulraster_cm / 100 * CDec(CType(comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung).Anzahl))
+		staenderAuszugVersatz = CDbl(getAktuellesDach().Modulraster_cm / 100 * CDec(CType(comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung).Anzahl))
 		' Only the button passes True. A Belegung change recalculates without discarding fields.
 		If p_BerechnungDurchfuehren Then
 			Call ModuleZuruecksezen()

@@ -14,7 +14,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
     Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements Galnelio.IUserGestellsystemTyp.erstelleGestellsystemVonGUI
 
         Dim dzdaten As PVscout.Dachzeichnung.DatenDachzeichnung
-        dzdaten = CType(getDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        dzdaten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         Dim g As PVscout.BaseGestellsystem.Calnovia = New PVscout.BaseGestellsystem.Calnovia(Me.Parent.PVModul)
 
@@ -56,13 +56,13 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         ' Otherwise g keeps the values it was constructed with.
         If Me.AuflastKlemmenCombo.SelectedIndex <> -1 Then
 
-            g.Klemmtyp = CType(Me.AuflastKlemmenCombo.SelectedItem, Calnovia.Typ.Klemmsystem)
+            g.Klemmsystem = CType(Me.AuflastKlemmenCombo.SelectedItem, Calnovia.Typ.Klemmsystem)
 
             ' RAPID
-            g.IstRapid = g.Klemmtyp = Calnovia.Typ.Klemmsystem.RAPID OrElse g.Klemmtyp = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG OrElse g.Klemmtyp = Calnovia.Typ.Klemmsystem.RAPID_SW
-            g.IstKralle = g.Klemmtyp = Calnovia.Typ.Klemmsystem.KRALLE
+            g.IstRapid = g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW
+            g.IstKralle = g.Klemmsystem = Calnovia.Typ.Klemmsystem.KRALLE
 
-            If g.Klemmtyp = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG OrElse g.Klemmtyp = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG Then
+            If g.Klemmsystem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG Then
                 g.EndklammernAusführungMitErdung = True
             Else
                 g.EndklammernAusführungMitErdung = False
@@ -70,9 +70,9 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         End If
 
-        ' This check sits outside the clamp selection block, so it reads g.Klemmtyp as it stands,
+        ' This check sits outside the clamp selection block, so it reads g.Klemmsystem as it stands,
         ' even when no clamp is selected.
-        If g.Klemmtyp = Calnovia.Typ.Klemmsystem.RAPID_SW Then
+        If g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW Then
             g.demo_24_SchlüsselbreiteSchrauben = True
         End If
 
@@ -115,35 +115,35 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             Case PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
                 g.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, pv,
                                     sp, sb, hemmwinkel, eigentragendeKonstruktion,
-                                    CType(getDatenDachzeichnung().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
-                                    getDatenDachzeichnung().DachneigungBeruecksichtigen, getDatenDachzeichnung().Hemmwinkel, Nothing)
+                                    CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
+                                    getAktuellesDach().DachneigungBeruecksichtigen, getAktuellesDach().Hemmwinkel, Nothing)
 
             Case PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG
                 g.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, pv,
                                       sp, sb, hemmwinkel, eigentragendeKonstruktion,
-                                       CType(getDatenDachzeichnung().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
-                                      getDatenDachzeichnung().DachneigungBeruecksichtigen, getDatenDachzeichnung().Hemmwinkel, Nothing)
+                                       CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
+                                      getAktuellesDach().DachneigungBeruecksichtigen, getAktuellesDach().Hemmwinkel, Nothing)
 
             Case PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX
                 ' SingleFix always passes False for taking the roof pitch into account, whatever
                 ' the roof drawing says.
                 g.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.SingleFix, Galnelio.Typ.Gestellsystem),
                                      pv, sp, sb, hemmwinkel, eigentragendeKonstruktion,
-                                     CType(getDatenDachzeichnung().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
-                                     False, getDatenDachzeichnung().Hemmwinkel, Nothing)
+                                     CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
+                                     False, getAktuellesDach().Hemmwinkel, Nothing)
 
             Case PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
                 g.erzeugeIGestellsystem(CType(Calnovia.Typ.Gestellsystem.FixZ, Galnelio.Typ.Gestellsystem), pv,
                              sp, sb, hemmwinkel, eigentragendeKonstruktion,
-                              CType(getDatenDachzeichnung().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
-                              getDatenDachzeichnung().DachneigungBeruecksichtigen, getDatenDachzeichnung().Hemmwinkel,
+                              CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
+                              getAktuellesDach().DachneigungBeruecksichtigen, getAktuellesDach().Hemmwinkel,
                               CType(Me.UserFixZParameter.Parameter, PVscout.Gestellsystem.Calnovia.FixZParameter))
 
             Case Else
                 g.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, pv,
                                       sp, sb, hemmwinkel, eigentragendeKonstruktion,
-                                       CType(getDatenDachzeichnung().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
-                                      getDatenDachzeichnung().DachneigungBeruecksichtigen, getDatenDachzeichnung().Hemmwinkel, Nothing)
+                                       CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
+                                      getAktuellesDach().DachneigungBeruecksichtigen, getAktuellesDach().Hemmwinkel, Nothing)
         End Select
 
         Return g

@@ -43,7 +43,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         Dim dachzeichnungsDaten As DatenDachzeichnung
         Dim gewaehltesBfm As Calnovia.Artikel.Haken
 
-        dachzeichnungsDaten = CType(getDatenDachzeichnung(), DatenDachzeichnung)
+        dachzeichnungsDaten = CType(getAktuellesDach(), DatenDachzeichnung)
 
         Me.uebernehmeModulUndBfm(CType(dachzeichnungsDaten.Modul, PVModul), p_gewaehltesBfm)
 
@@ -157,7 +157,7 @@ ProfilAuswahlZuruecksetzen:
 
         Dim dachzeichnungsDaten As DatenDachzeichnung
         Dim index As Integer
-        dachzeichnungsDaten = CType(getDatenDachzeichnung(), DatenDachzeichnung)
+        dachzeichnungsDaten = CType(getAktuellesDach(), DatenDachzeichnung)
 
         index = 0
 

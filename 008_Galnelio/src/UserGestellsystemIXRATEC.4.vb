@@ -12,7 +12,7 @@ Partial Public Class UserGestellsystemIXRATEC
     ''' </summary>
     Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
 
-        Dim daten As DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
+        Dim daten As DatenDachzeichnung = ModPVscout.getAktuellesDach()
 
         ' Exits before any control changes while the panel has no parent form or that form has no
         ' module, because the module picture depends on the module's frame type.
@@ -152,7 +152,7 @@ Partial Public Class UserGestellsystemIXRATEC
             setBildVonArtikel(ModPVscout.PfadArtikelbilder, haken.ArtikelNr, PictureBox_Haken)
 
             ' Converts the fastener spacing from cm to m, e.g. 120 cm becomes 1.2.
-            abstandBFM_m = CDbl(ModPVscout.getDatenDachzeichnung().AbstandBefestigungsmittel_cm / 100)
+            abstandBFM_m = CDbl(ModPVscout.getAktuellesDach().AbstandBefestigungsmittel_cm / 100)
             BerechneAuslastungHaken(CDec(abstandBFM_m))
 
         Else
@@ -182,7 +182,7 @@ Partial Public Class UserGestellsystemIXRATEC
         Dim maxZugkraft_kN As Decimal
 
         projekt = ModPVscout.g_projekt
-        daten = ModPVscout.getDatenDachzeichnung()
+        daten = ModPVscout.getAktuellesDach()
         FeBhd_kN_pro_m2 = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(projekt, daten)
         ' Wind load goes into cntLst and snow load into glbLast, so the variables are not in tuple
         ' order.

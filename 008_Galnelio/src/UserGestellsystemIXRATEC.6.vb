@@ -56,7 +56,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Public Sub initGestellsystemTyp(p_Dachart As Typ.Dachart, p_Eindeckung As Typ.Dacheindeckung) Implements IUserGestellsystemTyp.initGestellsystemTyp
 
         'jetzt das gestell für den Dachtyp konfigurieren
-        initAnstellwinkel(getDatenDachzeichnung.BaseGestellsystem.SonnenEinfallwinkel_grad)
+        initAnstellwinkel(getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad)
 
         initSchienen()
 

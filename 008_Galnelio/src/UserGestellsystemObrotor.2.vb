@@ -32,7 +32,7 @@ Partial Public Class UserGestellsystemObrotor
     Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements Galnelio.IUserGestellsystemTyp.erstelleGestellsystemVonGUI
         Dim obrotorGestellsystem As PVscout.BaseGestellsystem.Obrotor = New PVscout.BaseGestellsystem.Obrotor
 
-        Dim dachzeichnungsDaten As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim dachzeichnungsDaten As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim plzRegion As Integer = ModPVscout.getRegion()
         Dim anstellwinkel As Integer = 10
 
@@ -121,7 +121,7 @@ Partial Public Class UserGestellsystemObrotor
         ' With no parent, project and module come from the global ModPVscout state.
         If (Me.Parent Is Nothing) Then
             aktuellesProjekt = ModPVscout.g_projekt
-            modul = TryCast(ModPVscout.getDatenDachzeichnung().PVModul, Galnelio.Artikel.PVModul)
+            modul = TryCast(ModPVscout.getAktuellesDach().PVModul, Galnelio.Artikel.PVModul)
         Else
             aktuellesProjekt = Me.Parent.Projekt
             modul = Me.Parent.PVModul

@@ -186,8 +186,8 @@ Partial Public Class UserGestellsystemVelterex
     Private Sub initGestellsystem()
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = Nothing
 
-        datenDachzeichnung = CType(ModPVscout.getDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
-        ' Throws NullReferenceException if getDatenDachzeichnung returns Nothing.
+        datenDachzeichnung = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        ' Throws NullReferenceException if getAktuellesDach returns Nothing.
         Me.DachzeichnungVorhanden = Not datenDachzeichnung.Dachflaechen.IsEmpty
 
         Me.initDropDownBodenbefestigung()

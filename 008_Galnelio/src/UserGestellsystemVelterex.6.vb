@@ -62,7 +62,7 @@ Partial Public Class UserGestellsystemVelterex
                 Me.labInfoSchienenVerfuegbarkeit.Visible = False
             End If
 
-            datenDach = CType(ModPVscout.getDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+            datenDach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
             ' The ordering hint is switched on only when roof data exists and carries no hint text
             ' of its own.
             If datenDach.istVorhanden AndAlso datenDach.Hinweis = String.Empty Then
