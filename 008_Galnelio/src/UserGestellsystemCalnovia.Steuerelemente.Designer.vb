@@ -42,4 +42,11 @@ Partial Class UserGestellsystemCalnovia
     Friend WithEvents rbAluGrid15 As New System.Windows.Forms.RadioButton
     Friend WithEvents txtEndklemmenHoehe As New Galnelio.Controls.TextBox
     Friend WithEvents txtMittelklemmenHoehe As New Galnelio.Controls.TextBox
+
+    ''' <summary>Die Form, in der die Oberfläche steht (FrmGestellsystem).</summary>
+    Private ReadOnly Property Gestellsystem As Object
+        Get
+            Return Me.ParentForm
+        End Get
+    End Property
 End Class

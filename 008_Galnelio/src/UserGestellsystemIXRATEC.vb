@@ -7,7 +7,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
 #Region "Übergabe an GUI"
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
-        Dim dd As PVscout.Dachzeichnung.DatenDachzeichnung = CType(AktuelleDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim dd As PVscout.Dachzeichnung.DatenDachzeichnung = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim gestellsystem As PVscout.BaseGestellsystem.IXRATEC = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.IXRATEC)
 
         ' A missing or non-IXRATEC rack is replaced by a fresh default one that carries the given
@@ -135,9 +135,9 @@ Partial Public Class UserGestellsystemIXRATEC
             ' StandardNeigungswinkel.
             If gestellsystem.Winkel < 1 Or gestellsystem.Winkel > 90 Then
                 Try
-                    If AktuelleDachzeichnung IsNot Nothing AndAlso AktuelleDachzeichnung.Gestellsystem IsNot Nothing Then
-                        If AktuelleDachzeichnung.Gestellsystem.Winkel > 1 Then
-                            CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = AktuelleDachzeichnung.Gestellsystem.Winkel
+                    If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
+                        If getAktuellesDach().Gestellsystem.Winkel > 1 Then
+                            CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = getAktuellesDach().Gestellsystem.Winkel
                             ' Leaves the whole method, which is safe only while the angle stays
                             ' the last step.
                             Exit Sub

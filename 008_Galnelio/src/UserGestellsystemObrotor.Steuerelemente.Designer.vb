@@ -60,4 +60,11 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents TextBoxMaximalerFlaechenanteilvariabel As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents TextBoxSteinGroesse As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents TextBoxVorgabeLL As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+
+    ''' <summary>Die Form, in der die Oberfläche steht (FrmGestellsystem).</summary>
+    Private ReadOnly Property Elternform As Object
+        Get
+            Return Me.ParentForm
+        End Get
+    End Property
 End Class

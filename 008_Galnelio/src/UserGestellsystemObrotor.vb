@@ -10,7 +10,7 @@ Partial Public Class UserGestellsystemObrotor
         Dim gestell As PVscout.BaseGestellsystem.Obrotor
         Dim bFlachdach As Boolean
 
-        daten = CType(ModPVscout.AktuelleDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+        daten = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         gestell = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.Obrotor)
 
@@ -148,8 +148,8 @@ Partial Public Class UserGestellsystemObrotor
 
             Try
 
-                If Not ModPVscout.AktuelleDachzeichnung Is Nothing AndAlso ModPVscout.AktuelleDachzeichnung.Gestellsystem IsNot Nothing AndAlso ModPVscout.AktuelleDachzeichnung.Gestellsystem.Neigungswinkel > 1 Then
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.AktuelleDachzeichnung.Gestellsystem.Neigungswinkel
+                If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel > 1 Then
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel
                 Else
                     Me.Elternform.napNeigungswinkel.Value = ModPVscout.StandardNeigungswinkel
                 End If

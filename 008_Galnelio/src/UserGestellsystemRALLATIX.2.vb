@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         Dim z1, z2, z3, z4 As Integer
 
-        Daten = CType(AktuelleDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Daten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         ' The combos must be filled before the matching loops below. Otherwise the stored
         ' selections find no items and fall back to the first entry.
@@ -210,9 +210,9 @@ Partial Public Class UserGestellsystemRALLATIX
 
             Try
 
-                If AktuelleDaten() IsNot Nothing AndAlso AktuelleDaten().Gestellsystem IsNot Nothing AndAlso AktuelleDaten().Gestellsystem.Anstellwinkel > 1 Then
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.Anstellwinkel > 1 Then
 
-                    Parent.nudAnstellwinkel.Value = AktuelleDaten().Gestellsystem.Anstellwinkel
+                    Parent.nudAnstellwinkel.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
 
                 Else
 
@@ -259,7 +259,7 @@ Partial Public Class UserGestellsystemRALLATIX
         Dim Modul As Galnelio.Artikel.PVModul
         gs = New PVscout.BaseGestellsystem.RallaTix
 
-        Daten = CType(AktuelleDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Daten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
 
         If p_DatenVonOberflaecheUbernehmen Then
