@@ -111,15 +111,15 @@ Partial Class UserGestellsystemCalnovia
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
             ElseIf CBool(CalnoviaGestell.IsCalnoviaZweilagig) = True Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG
-            ElseIf CalnoviaGestell.CalnoviaKonstruktion IsNot Nothing AndAlso TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.SingleFix Then
+            ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.SingleFix Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX
-            ElseIf CalnoviaGestell.CalnoviaKonstruktion IsNot Nothing AndAlso TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGrid AndAlso Not TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
+            ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid AndAlso Not TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID
-            ElseIf CalnoviaGestell.CalnoviaKonstruktion IsNot Nothing AndAlso TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
+            ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS
-            ElseIf CalnoviaGestell.CalnoviaKonstruktion IsNot Nothing AndAlso TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGrid100 AndAlso Not TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
+            ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid100 AndAlso Not TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100
-            ElseIf CalnoviaGestell.CalnoviaKonstruktion IsNot Nothing AndAlso TypeOf (CalnoviaGestell.CalnoviaKonstruktion) Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
+            ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS
             Else
                 Me.cBox_Gestellsystem.SelectedIndex = 0
@@ -359,16 +359,16 @@ Partial Class UserGestellsystemCalnovia
 
             ' An angle of exactly fifteen degrees selects the 15° option; any other angle selects
             ' the other option. For non-AluGrid constructions neither option is changed.
-            If TypeOf CalnoviaGestell.CalnoviaKonstruktion Is PVscout.Gestellsystem.Calnovia.AluGrid OrElse TypeOf CalnoviaGestell.CalnoviaKonstruktion Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
-                If CType(CalnoviaGestell.CalnoviaKonstruktion, PVscout.Gestellsystem.Calnovia.AluGrid).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
+            If TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid OrElse TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
+                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
                     Me.rb_AluGrid_15Grad.Checked = True
                 Else
                     Me.rb_AluGrid_SonstigerWinkel.Checked = True
                 End If
             End If
 
-            If TypeOf CalnoviaGestell.CalnoviaKonstruktion Is PVscout.Gestellsystem.Calnovia.AluGrid100 OrElse TypeOf CalnoviaGestell.CalnoviaKonstruktion Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
-                If CType(CalnoviaGestell.CalnoviaKonstruktion, PVscout.Gestellsystem.Calnovia.AluGrid100).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
+            If TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100 OrElse TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
+                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid100).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
                     Me.rb_AluGrid100_15Grad.Checked = True
                 Else
                     Me.rb_AluGrid100_SonstigerWinkel.Checked = True

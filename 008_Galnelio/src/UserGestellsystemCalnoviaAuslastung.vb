@@ -54,10 +54,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' The branches are checked in this order, so a system that matches several flags gets
             ' the first matching type.
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID
-        ElseIf Gestellsystem.BasisGestell IsNot Nothing AndAlso TypeOf Gestellsystem.BasisGestell Is PVscout.Gestellsystem.Calnovia.FixZ Then
+        ElseIf Gestellsystem.IGestellsystem IsNot Nothing AndAlso TypeOf Gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
 
-            GewaehlterParameterFixZ = CType(CType(Gestellsystem.BasisGestell, PVscout.Gestellsystem.Calnovia.FixZ).Kombinationsparameter, PVscout.Gestellsystem.Calnovia.FixZParameter)
+            GewaehlterParameterFixZ = CType(CType(Gestellsystem.IGestellsystem, PVscout.Gestellsystem.Calnovia.FixZ).Kombinationsparameter, PVscout.Gestellsystem.Calnovia.FixZParameter)
             Ueberstand = GewaehlterParameterFixZ.Ueberstand
             Me.UeberstandEinstellung.LabelWert.Text = Ueberstand.ToString()
             ' The track bar counts tenths above 20, so an overhang of 25.5 gives (25.5 - 20) * 10
@@ -74,7 +74,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
         ElseIf Gestellsystem.IstZweilagig Then
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG
-        ElseIf Gestellsystem.BasisGestell IsNot Nothing AndAlso TypeOf Gestellsystem.BasisGestell Is PVscout.Gestellsystem.Calnovia.SingleFix Then
+        ElseIf Gestellsystem.IGestellsystem IsNot Nothing AndAlso TypeOf Gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Calnovia.SingleFix Then
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX
         Else
             Me.ComboBoxGestellsystemtyp.SelectedIndex = 0
@@ -95,22 +95,22 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         '### Haken auswählen ###
         If Gestellsystem.IstZweilagig Then
-            Me.HakenAuswaehlen(Me.ComboBoxHakenOben, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken))
-            Me.HakenAuswaehlen(Me.ComboBoxHakenUnten, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken))
+            Me.HakenAuswaehlen(Me.ComboBoxHakenOben, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken))
+            Me.HakenAuswaehlen(Me.ComboBoxHakenUnten, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken))
         Else
-            Me.HakenAuswaehlen(Me.ComboBoxHakenOben, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken))
-            Me.HakenAuswaehlen(Me.ComboBoxHakenUnten, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken))
+            Me.HakenAuswaehlen(Me.ComboBoxHakenOben, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken))
+            Me.HakenAuswaehlen(Me.ComboBoxHakenUnten, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken))
         End If
 
         '### Ladestruktur aufbauen ###
-        GestellsystemBasis = TryCast(Gestellsystem.BasisGestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
+        GestellsystemBasis = TryCast(Gestellsystem.IGestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
         ' Anything other than a BasisGestellCalnovia base is built as a single-layer load
         ' structure.
         istZweilagig = False
         If GestellsystemBasis IsNot Nothing Then
             istZweilagig = GestellsystemBasis.IstZweilagig
         End If
-        Call Me.AufbaueLadestruktur(istZweilagig, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken), Gestellsystem.Ueberdachung, Gestellsystem.Ueberstand)
+        Call Me.AufbaueLadestruktur(istZweilagig, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken), Gestellsystem.Ueberdachung, Gestellsystem.Ueberstand)
 
         ' Upright modules are stored as the opposite of the landscape flag.
         Me.CheckBoxHochkant.Checked = Not Gestellsystem.IstQuer
@@ -136,7 +136,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         ' The clamp and screw lists are filled here, so the selections below search the current
         ' article lists.
-        Me.ArtikellistenFuellen(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul, CType(Gestellsystem.Haken, Calnovia.Artikel.Haken))
+        Me.ArtikellistenFuellen(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul, CType(Gestellsystem.Dachhaken, Calnovia.Artikel.Haken))
 
         '### Klemmsystem auswählen ###
         If Gestellsystem.Klemmsystem IsNot Nothing Then

@@ -79,7 +79,7 @@ Partial Public Class UserGestellsystem
 
         ' Hooks, rails, clamps, spacing, elevation and terrain are only filled for Zenlalio
         ' frames. Any other frame goes straight to the tilt.
-        If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+        If TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
 
             Me.LastenAnzeigen(datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort, Nothing)
 
@@ -204,18 +204,18 @@ Partial Public Class UserGestellsystem
             Datensatz = ""
 
             ' Aufständerung je nach Gestell ermitteln
-            If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
-                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Aufstaenderung.ToString(), "")
-                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Hoehe.ToString()
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
-                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Aufstaenderung.ToString(), "")
-                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Hoehe.ToString()
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
-                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Aufstaenderung.ToString(), "")
-                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Hoehe.ToString()
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
-                Datensatz = Format(CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Aufstaenderung.ToString(), "")
-                Me.TextBoxHoehe.Text = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Hoehe.ToString()
+            If TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).Hoehe.ToString()
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
+                Datensatz = Format(CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Aufstaenderung.ToString(), "")
+                Me.TextBoxHoehe.Text = CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).Hoehe.ToString()
             End If
 
             ' Only the four elevated frame types fill Datensatz. For all other frames the
@@ -243,22 +243,22 @@ Partial Public Class UserGestellsystem
             ' second entry.
             Me.AnordnungFuellen()
 
-            If TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
+            If TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung Then
                 ' With a rear wall the second entry is chosen, but only if the list has at least
                 ' two entries. Otherwise the filled default stays.
-                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+                If CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
                     Me.ComboBoxAnordnung.SelectedIndex = 1
                 End If
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
-                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung Then
+                If CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
                     Me.ComboBoxAnordnung.SelectedIndex = 1
                 End If
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
-                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung Then
+                If CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
                     Me.ComboBoxAnordnung.SelectedIndex = 1
                 End If
-            ElseIf TypeOf gestellsystem.Gestell Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
-                If CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
+            ElseIf TypeOf gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung Then
+                If CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).MitRueckwand AndAlso Me.ComboBoxAnordnung.Items.Count > 1 Then
                     Me.ComboBoxAnordnung.SelectedIndex = 1
                 End If
             End If
@@ -266,8 +266,8 @@ Partial Public Class UserGestellsystem
             Me.GelaendekategorienFuellen()
 
             ' Geländekategorie auswählen
-            If Me.ComboBoxGelaendekategorie.Items.Count > 0 AndAlso TypeOf Me.ComboBoxGelaendekategorie.Items(0) Is Galnelio.Standort.Typ.GelaendekategorieVerfeinerung AndAlso CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie IsNot Nothing Then
-                Me.ComboBoxGelaendekategorie.SelectedItem = CType(gestellsystem.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie
+            If Me.ComboBoxGelaendekategorie.Items.Count > 0 AndAlso TypeOf Me.ComboBoxGelaendekategorie.Items(0) Is Galnelio.Standort.Typ.GelaendekategorieVerfeinerung AndAlso CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie IsNot Nothing Then
+                Me.ComboBoxGelaendekategorie.SelectedItem = CType(gestellsystem.IGestellsystem, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Gelaendekategorie
             ElseIf Me.ComboBoxGelaendekategorie.Items.Count > 0 Then
                 Me.ComboBoxGelaendekategorie.SelectedIndex = 0
             End If
