@@ -19,7 +19,7 @@ Partial Public Class UserGestellsystemLanvotra
         Dim istFlachdach As Boolean
         Dim istPlan As Boolean
 
-        daten = CType(GetElementDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        daten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         g = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.Lanvotra)
 
         ' kein Gestellsystem übergeben -> neues anlegen
@@ -177,9 +177,9 @@ Partial Public Class UserGestellsystemLanvotra
 
             Try
 
-                If GetElementDaten() IsNot Nothing AndAlso GetElementDaten().Gestellsystem IsNot Nothing Then
-                    If GetElementDaten().Gestellsystem.Neigung > 1 Then
-                        DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(GetElementDaten().Gestellsystem.Neigung)
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
+                    If getAktuellesDach().Gestellsystem.Neigung > 1 Then
+                        DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(getAktuellesDach().Gestellsystem.Neigung)
                         ' Leaving here skips nothing, since the tilt is the last step.
                         Exit Sub
                     End If

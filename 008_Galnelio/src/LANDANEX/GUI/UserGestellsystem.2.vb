@@ -22,7 +22,7 @@ Partial Public Class UserGestellsystem
     ''' <remarks></remarks>
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
 
-        Dim d As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(FormHauptseite.getDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim d As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim gS As PVscout.BaseGestellsystem.LANDANEX = TryCast(CObj(p_Gestellsystem), PVscout.BaseGestellsystem.LANDANEX)
         Dim vGS As LANDANEX.Gestellsystem.Basis = Nothing
         Dim istFlachdach As Boolean
@@ -144,8 +144,8 @@ Partial Public Class UserGestellsystem
         ' to the current system's angle when that is above 1, otherwise to the standard angle.
         If gS.AutoWinkel < 1 Or gS.AutoWinkel > 90 Then
             Try
-                If FormHauptseite.getDaten() IsNot Nothing AndAlso FormHauptseite.getDaten().AktuellesGestellsystem IsNot Nothing AndAlso FormHauptseite.getDaten().AktuellesGestellsystem.AutoWinkel > 1 Then
-                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(FormHauptseite.getDaten().AktuellesGestellsystem.AutoWinkel)
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem.AutoWinkel > 1 Then
+                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
                 Else
                     DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
                 End If

@@ -89,41 +89,41 @@ Namespace LANDANEX.GUI
                     schlitzvorgabe = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.EINLEGESYSTEM_EINLAGIG, modul,
                                          windlast,
-                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach)
+                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach(dachzeichnung.Dachart))
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG
                     schlitzvorgabe = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     konfiguriereGestellsystem(gestellsystem, Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, modul,
                                        windlast,
-                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach)
+                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach(dachzeichnung.Dachart))
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG
                     schlitzvorgabe = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     kabelverlegetyp = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     konfiguriereGestellsystem(gestellsystem, Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, modul,
                                        windlast,
-                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach)
+                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach(dachzeichnung.Dachart))
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG
                     schlitzvorgabe = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     kabelverlegetyp = DirectCast(LANDANEX.Typ.Schienentyp.getByKey(""), LANDANEX.Typ.Schienentyp)
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.EINLEGESYSTEM_ZWEILAGIG, modul,
                                       windlast,
-                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach)
+                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, CBool(moduleQuer), CBool(aufstaenderverkuerzung), dachzeichnung.istFlachdach(dachzeichnung.Dachart))
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_SUED
                     ' Tilted systems always pass False for cross-mounted modules and shortened
                     ' stands, whatever the checkboxes show.
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.AUFSTAENDERUNG_SUED, modul,
                                               windlast,
-                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach)
+                                         schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach(dachzeichnung.Dachart))
                     ' The angle is assigned after configuring, so it overrides whatever
                     ' konfiguriereGestellsystem set.
                     gestellsystem.Anstellwinkel = winkel
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_OSTWEST
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.AUFSTAENDERUNG_OSTWEST, modul,
-                                      windlast, schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach)
+                                      windlast, schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach(dachzeichnung.Dachart))
                     gestellsystem.Anstellwinkel = winkel
 
                 Case Else
@@ -131,7 +131,7 @@ Namespace LANDANEX.GUI
                     ' forced off.
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.EINLEGESYSTEM_EINLAGIG, modul,
                                       windlast,
-                                          schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach)
+                                          schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach(dachzeichnung.Dachart))
             End Select
 
 
