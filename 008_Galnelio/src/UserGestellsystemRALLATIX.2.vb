@@ -33,7 +33,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             gs = New PVscout.BaseGestellsystem.RallaTix
 
-            gs.Anstellwinkel = p_SonnenEinfallwinkelGrad
+            gs.Anstellwinkel_grad = p_SonnenEinfallwinkelGrad
 
         End If
 
@@ -206,7 +206,7 @@ Partial Public Class UserGestellsystemRALLATIX
         ' An angle outside 1 to 90 counts as unset, which covers a fresh system built from a sun
         ' angle of 0. It then falls back to the current data's angle, or to the standard angle. A
         ' stored angle of exactly 1 fails the "> 1" test and also takes the standard angle.
-        If gs.Anstellwinkel < 1 Or gs.Anstellwinkel > 90 Then
+        If gs.Anstellwinkel_grad < 1 Or gs.Anstellwinkel_grad > 90 Then
 
             Try
 
@@ -228,7 +228,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         Else
 
-            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel
+            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel_grad
 
         End If
 
@@ -323,7 +323,7 @@ Partial Public Class UserGestellsystemRALLATIX
                 ' CInt rounds half to even, so 30.5 becomes 30 and 31.5 becomes 32. The angle is
                 ' only taken while the control is enabled; otherwise the default from the new
                 ' system stays.
-                gs.Anstellwinkel = CInt(Parent.nudAnstellwinkel.Value)
+                gs.Anstellwinkel_grad = CInt(Parent.nudAnstellwinkel.Value)
 
             End If
 

@@ -6,6 +6,7 @@ Namespace PVscout
 Partial Class UserGestellsystemCalnovia
     Friend WithEvents chkAlugrid100Option As New Galnelio.Controls.ComboBox
     Friend WithEvents chkAlugridOption As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboGestellsystemTyp As New Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents lblAlugrid100Beschreibung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAlugrid100Titel As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAlugridBeschreibung As New Galnelio.Controls.LabelLanguage
