@@ -20,7 +20,16 @@ Partial Class UserGestellsystemCalnovia
     Friend WithEvents chkOhneSchienenverbinder As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chkSchraube As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cmbDachbefestigung As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbBefestigungsmittel As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbEindeckung As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbGestellsystem As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbHakenVariante As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbKlemmsystem As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbSchraube As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbStuetze As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmbTraegerprofil As New Galnelio.Controls.ComboBox
+    Friend WithEvents Montagezeit As New Galnelio.Controls.NumericUpDown
+    Friend WithEvents uneAnstellwinkel As New Galnelio.Controls.NumericUpDown
     Friend WithEvents cmbHaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbSchienenlaenge As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbSchraubeAnschluss As New Galnelio.Controls.ComboBox

@@ -168,23 +168,23 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         '### Gestellbelegung auswählen ###
         If Gestellsystem.GestellBelegung IsNot Nothing Then
-            If Me.ListBoxGestellBelegung.Items.Count > 0 Then
-                For j = 0 To Me.ListBoxGestellBelegung.Items.Count - 1
-                    If CType(Me.ListBoxGestellBelegung.Items(j), GestellBelegung) = Gestellsystem.GestellBelegung Then
-                        Me.ListBoxGestellBelegung.SelectedIndex = j
+            If Me.comboGestellbelegung.Items.Count > 0 Then
+                For j = 0 To Me.comboGestellbelegung.Items.Count - 1
+                    If CType(Me.comboGestellbelegung.Items(j), GestellBelegung) = Gestellsystem.GestellBelegung Then
+                        Me.comboGestellbelegung.SelectedIndex = j
                         Exit For
                     End If
                 Next
             End If
-        ElseIf Me.ListBoxGestellBelegung.SelectedIndex = -1 Then
-            If Me.ListBoxGestellBelegung.Items.Count > 0 Then
-                Me.ListBoxGestellBelegung.SelectedIndex = 0
+        ElseIf Me.comboGestellbelegung.SelectedIndex = -1 Then
+            If Me.comboGestellbelegung.Items.Count > 0 Then
+                Me.comboGestellbelegung.SelectedIndex = 0
             End If
         End If
 
-        If Me.ListBoxGestellBelegung.SelectedIndex = -1 Then
-            If Me.ListBoxGestellBelegung.Items.Count > 0 Then
-                Me.ListBoxGestellBelegung.SelectedIndex = 0
+        If Me.comboGestellbelegung.SelectedIndex = -1 Then
+            If Me.comboGestellbelegung.Items.Count > 0 Then
+                Me.comboGestellbelegung.SelectedIndex = 0
             End If
         End If
 
