@@ -33,8 +33,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         If m_zeigeSchienenLangenAuswahl = True Then
-            If Me.SchienenlaengenCombo.SelectedItem IsNot Nothing Then
-                g.Schienenlaenge = konvertiereLaenge(getSchienenlaenge(DirectCast(Me.SchienenlaengenCombo.SelectedItem, SchienenlaengenAuswahl)))
+            If Me.ComboBoxSchienenlaengen.SelectedItem IsNot Nothing Then
+                g.Schienenlaenge = konvertiereLaenge(getSchienenlaenge(DirectCast(Me.ComboBoxSchienenlaengen.SelectedItem, SchienenlaengenAuswahl)))
             End If
         End If
 
@@ -90,7 +90,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             g.Zusatzlast = CDec(Me.Parent.Zusatzlast.Wert)
         End If
 
-        g.GestellBelegung = CType(Me.GestellBelegungCombo.SelectedItem, Galnelio.Typ.GestellBelegung)
+        g.GestellBelegung = CType(Me.comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung)
 
         ' wg. lastberechnung...
         Dim aktProjekt As Projekt = Me.Parent.Projekt

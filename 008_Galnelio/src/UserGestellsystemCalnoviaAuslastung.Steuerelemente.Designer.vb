@@ -89,4 +89,12 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     Friend WithEvents TraegerProfilLv As New Galnelio.Controls.ListView
     Friend WithEvents txtSpannungsLaengeModulKlemmen As New Galnelio.Controls.TextBox
     Friend WithEvents UserGestellsystemkonfigurationFixZ1 As UserGestellsystemkonfigurationFixZ
+    Friend WithEvents AuflastKlemmenCombo As New Galnelio.Controls.ComboBox
+    Friend WithEvents CheckBoxHalteschraube As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxHochkant As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxUeberstand As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents ComboBoxHakenOben As New Galnelio.Controls.ComboBox
+    Friend WithEvents ComboBoxHakenUnten As New Galnelio.Controls.ComboBox
+    Friend WithEvents HakenVarianteComboKlickTop As New Galnelio.Controls.ComboBox
+    Friend WithEvents TraegerProfilCombo As New Galnelio.Controls.ComboBox
 End Class
