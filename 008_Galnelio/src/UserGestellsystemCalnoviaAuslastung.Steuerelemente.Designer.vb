@@ -97,4 +97,14 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     Friend WithEvents ComboBoxHakenUnten As New Galnelio.Controls.ComboBox
     Friend WithEvents HakenVarianteComboKlickTop As New Galnelio.Controls.ComboBox
     Friend WithEvents TraegerProfilCombo As New Galnelio.Controls.ComboBox
+
+    ''' <summary>Wählt in der Liste den Haken aus, wie die Gestellbelegung oben in GestellsystemAufGUISchreiben gewählt wird.</summary>
+    Private Sub HakenAuswaehlen(ByVal p_Liste As Galnelio.Controls.ComboBox, ByVal p_Haken As Calnovia.Artikel.Haken)
+        For j As Integer = 0 To p_Liste.Items.Count - 1
+            If Object.Equals(p_Haken, p_Liste.Items(j)) Then
+                p_Liste.SelectedIndex = j
+                Exit For
+            End If
+        Next
+    End Sub
 End Class
