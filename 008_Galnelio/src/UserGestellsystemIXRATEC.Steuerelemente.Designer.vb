@@ -30,7 +30,7 @@ Partial Class UserGestellsystemIXRATEC
     Friend WithEvents Label_Hakenbelastung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents Label_Hakenbild As New Galnelio.Controls.LabelLanguage
     Friend WithEvents Label_Sparrenabstand As New Galnelio.Controls.LabelLanguage
-    Friend WithEvents lb_BodenSparrenhalter As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents lb_BodenSparrenhalter As New System.Windows.Forms.ListBox
     Friend WithEvents numSonnenEinfallwinkel_grad As New Galnelio.Controls.NumericUpDownDecimal
     Friend WithEvents PictureBox_Gestellsystem As New Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox_Haken As New Galnelio.Controls.PictureBox
