@@ -12,6 +12,11 @@ Public Class GeneratorEinheitControl
     Private m_ID_ObererNachbar As Integer
     Private m_ID_UntererNachbar As Integer
 
+    ' A unit the system lays anew takes the next free unit number.
+    Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+        Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+    End Sub
+
     Public Sub New(ByVal id As Integer, _
                    ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                    ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))

@@ -14,6 +14,11 @@ Public Class GeneratorEinheitControl
     Private m_ID_ObererNachbar As Integer
     Private m_ID_UntererNachbar As Integer
 
+    ' A unit the system lays anew takes the next free unit number.
+    Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+        Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+    End Sub
+
     ''' <summary>
     ''' Konstruktor
     ''' </summary>
