@@ -89,6 +89,11 @@ Partial Public Class GestellsystemArt
         Me.m_ProjektTyp = String.Empty
     End Sub
 
+    Public Sub New(ByVal p_TextKey As String, ByVal p_ProjektTyp As String)
+        Me.m_TextKey = p_TextKey
+        Me.m_ProjektTyp = p_ProjektTyp
+    End Sub
+
 #End Region
 
 #Region "Methods"
