@@ -149,6 +149,16 @@ Namespace Welvotia.Artikel
 #End Region
 
 #Region " Kopie"
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>Kopieren, wie Artikel.New(Artikel): die Felder dieser Klasse kommen mit CopyTo.</summary>
+        Public Sub New(ByVal p_BlecheVerblechung As BlecheVerblechung)
+            MyClass.New()
+            p_BlecheVerblechung.CopyTo(Me, False)
+        End Sub
+
         Public Function Copy() As BlecheVerblechung
             Return New BlecheVerblechung(Me)
         End Function

@@ -81,6 +81,16 @@ Partial Public Class Buegel
         writer.WriteElementString("BuegelVariante", Galnelio.Helper.Enum.getEnumName(GetType(Galnelio.Dachzeichnung.BuegelVariante), CInt(Me.BuegelVariante)))
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>Kopieren, wie Artikel.New(Artikel): die Felder dieser Klasse kommen mit CopyTo.</summary>
+    Public Sub New(ByVal p_Buegel As Buegel)
+        MyClass.New()
+        p_Buegel.CopyTo(Me, False)
+    End Sub
+
     Public Shadows Function Copy() As Buegel
         Return New Buegel(Me)
     End Function

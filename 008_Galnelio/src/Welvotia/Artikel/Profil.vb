@@ -146,6 +146,16 @@ Partial Public Class Profil
 
 #End Region
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>Kopieren, wie Artikel.New(Artikel): die Felder dieser Klasse kommen mit CopyTo.</summary>
+    Public Sub New(ByVal p_Profil As Profil)
+        MyClass.New()
+        p_Profil.CopyTo(Me, False)
+    End Sub
+
     Public Function Copy() As Profil
         Return New Profil(Me)
     End Function
