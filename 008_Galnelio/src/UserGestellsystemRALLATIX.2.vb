@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         Dim z1, z2, z3, z4 As Integer
 
-        Daten = CType(AktuelleDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Daten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         ' The combos must be filled before the matching loops below. Otherwise the stored
         ' selections find no items and fall back to the first entry.
@@ -33,7 +33,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             gs = New PVscout.BaseGestellsystem.RallaTix
 
-            gs.Anstellwinkel = p_SonnenEinfallwinkelGrad
+            gs.Anstellwinkel_grad = p_SonnenEinfallwinkelGrad
 
         End If
 
@@ -206,13 +206,13 @@ Partial Public Class UserGestellsystemRALLATIX
         ' An angle outside 1 to 90 counts as unset, which covers a fresh system built from a sun
         ' angle of 0. It then falls back to the current data's angle, or to the standard angle. A
         ' stored angle of exactly 1 fails the "> 1" test and also takes the standard angle.
-        If gs.Anstellwinkel < 1 Or gs.Anstellwinkel > 90 Then
+        If gs.Anstellwinkel_grad < 1 Or gs.Anstellwinkel_grad > 90 Then
 
             Try
 
-                If AktuelleDaten() IsNot Nothing AndAlso AktuelleDaten().Gestellsystem IsNot Nothing AndAlso AktuelleDaten().Gestellsystem.Anstellwinkel > 1 Then
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.Anstellwinkel > 1 Then
 
-                    Parent.nudAnstellwinkel.Value = AktuelleDaten().Gestellsystem.Anstellwinkel
+                    Parent.nudAnstellwinkel.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
 
                 Else
 
@@ -228,7 +228,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         Else
 
-            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel
+            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel_grad
 
         End If
 
@@ -259,7 +259,7 @@ Partial Public Class UserGestellsystemRALLATIX
         Dim Modul As Galnelio.Artikel.PVModul
         gs = New PVscout.BaseGestellsystem.RallaTix
 
-        Daten = CType(AktuelleDaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Daten = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
 
         If p_DatenVonOberflaecheUbernehmen Then
@@ -323,7 +323,7 @@ Partial Public Class UserGestellsystemRALLATIX
                 ' CInt rounds half to even, so 30.5 becomes 30 and 31.5 becomes 32. The angle is
                 ' only taken while the control is enabled; otherwise the default from the new
                 ' system stays.
-                gs.Anstellwinkel = CInt(Parent.nudAnstellwinkel.Value)
+                gs.Anstellwinkel_grad = CInt(Parent.nudAnstellwinkel.Value)
 
             End If
 
