@@ -459,4 +459,24 @@ Public Class FrmBase
     End Sub
 #End Region
 
+#Region "Anzeige"
+    ''' <summary>
+    ''' True, wenn das Fenster geschlossen und freigegeben ist und neu angelegt werden muss.
+    ''' </summary>
+    Public ReadOnly Property IsNothingOrDisposed As Boolean
+        Get
+            Return Me.IsDisposed
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Holt das offene Fenster nach vorn.
+    ''' </summary>
+    Public Sub ShowOnTop()
+        Me.Show()
+        Me.BringToFront()
+        Me.Activate()
+    End Sub
+#End Region
+
 End Class

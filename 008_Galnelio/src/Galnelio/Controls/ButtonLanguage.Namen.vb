@@ -169,6 +169,33 @@ Namespace Galnelio.Controls
             Me.ToolTipText = p_schluessel
         End Sub
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PictureNormal As System.Drawing.Bitmap
+            Get
+                Return Me.Picture2DrawDefault
+            End Get
+            Set(ByVal value As System.Drawing.Bitmap)
+                Me.Picture2DrawDefault = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PictureFocus As System.Drawing.Bitmap
+            Get
+                Return Me.Picture2DrawHover
+            End Get
+            Set(ByVal value As System.Drawing.Bitmap)
+                Me.Picture2DrawHover = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Die Beschriftung aus dem Textschlüssel, wie TextKey.
+        ''' </summary>
+        Public Sub SetTextLanguage(ByVal p_textKey As String)
+            Me.TextKey = p_textKey
+        End Sub
+
     End Class
 
 End Namespace

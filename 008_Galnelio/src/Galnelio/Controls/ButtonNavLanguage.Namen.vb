@@ -9,6 +9,15 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property ImageTransparentColor As System.Drawing.Color
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NavigationControl As System.Windows.Forms.Control
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NextControl As System.Windows.Forms.Control
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PreviousControl As System.Windows.Forms.Control
+
     End Class
 
 End Namespace

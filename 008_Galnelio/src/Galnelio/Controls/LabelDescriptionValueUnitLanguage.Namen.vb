@@ -221,6 +221,28 @@ Namespace Galnelio.Controls
             Me.Value = CStr(p_value)
         End Sub
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextAlignment As System.Drawing.ContentAlignment
+            Get
+                Return Me.TextAlignmentValue
+            End Get
+            Set(ByVal value As System.Drawing.ContentAlignment)
+                Me.TextAlignmentValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguage As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueDefault As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueEditable As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueHighlighted As Boolean
+
     End Class
 
 End Namespace

@@ -58,6 +58,9 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguage As String
+
     End Class
 
 End Namespace

@@ -379,6 +379,62 @@ Namespace Galnelio.Controls
             Return 0D
         End Function
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AbstandDesc As Integer
+            Get
+                Return Me.AbstandBeschreibung
+            End Get
+            Set(ByVal value As Integer)
+                Me.AbstandBeschreibung = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescBold As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property HideSelection As Boolean
+            Get
+                Return Me.txtValue.HideSelection
+            End Get
+            Set(ByVal value As Boolean)
+                Me.txtValue.HideSelection = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MaxDecimalPlaces As Integer
+            Get
+                Return Me.DecimalPlaces
+            End Get
+            Set(ByVal value As Integer)
+                Me.DecimalPlaces = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NumericOnly As Boolean
+            Get
+                Return Me.NumbersOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.NumbersOnly = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextFormat As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Unit As String
+            Get
+                Return Me.TextUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextUnit = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

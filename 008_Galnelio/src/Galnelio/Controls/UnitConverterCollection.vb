@@ -6,6 +6,7 @@ Namespace Galnelio.Controls
             Unbekannt = 0
             Gewichte = 1
             Laengeneinheiten = 2
+            Millimeter = 3
         End Enum
 #End Region
 
