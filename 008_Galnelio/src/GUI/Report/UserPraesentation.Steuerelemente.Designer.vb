@@ -110,5 +110,67 @@ Namespace GUI.Report
         Friend WithEvents nudeDachzeichnungGestellsystem As Galnelio.Controls.NumericUpDown
         Friend WithEvents drpDachzeichnungPVGeneratorFarbe As Galnelio.Controls.ComboBox
         Friend WithEvents picDachzeichnungPVGeneratorFarbe As Galnelio.Controls.PictureBox
+
+        ' Die Auswahlkästchen und Seiten der mehrseitigen Präsentation (Teil 4).
+        Friend WithEvents CheckBoxAnlagenuebersicht As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxAnschreiben As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxBauantrag As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxBelegungsplan As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxDachansicht As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxDachdetails As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxDatenschutz As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxDeckblatt As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxGebaeudeansicht As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxHorizont As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxInhaltsverzeichnis As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxKomponenten As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxKonfigurationszeichnung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxLayoutMontageplan As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxModulfeld As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxNetzverteiler As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxProduktbeschreibung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxProduktraumerklärung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxProjektbeschreibung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxProjektdaten As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxSonnenstand As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxStatik As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxVerschattung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxVerschattungTabelle As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxVerschattungsanalyse As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxWirtschaftlichkeit As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents CheckBoxWirtschaftlichkeitPrivatkunde As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkBoxLageplan As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents PageAbspann As New Galnelio.Controls.Panel
+        Friend WithEvents page1Belegplan As New Galnelio.Controls.Panel
+        Friend WithEvents page7Wirtschaftlichkeit As New Galnelio.Controls.Panel
+        Friend WithEvents page8Haftungsausschluss As New Galnelio.Controls.Panel
+        Friend WithEvents pageAnforderungenRaumhoehe As New Galnelio.Controls.Panel
+        Friend WithEvents pageBaubeginn As New Galnelio.Controls.Panel
+        Friend WithEvents pageEinleitung As New Galnelio.Controls.Panel
+        Friend WithEvents pageEnvironment As New Galnelio.Controls.Panel
+        Friend WithEvents pageFaqFinanzierung As New Galnelio.Controls.Panel
+        Friend WithEvents pageFlachdachtraufe As New Galnelio.Controls.Panel
+        Friend WithEvents pageGereicht As New Galnelio.Controls.Panel
+        Friend WithEvents pageImpressum As New Galnelio.Controls.Panel
+        Friend WithEvents pageKreditzinsen As New Galnelio.Controls.Panel
+        Friend WithEvents pageMaterialliste As New Galnelio.Controls.Panel
+        Friend WithEvents pageModulflaechenbrandklasse As New Galnelio.Controls.Panel
+        Friend WithEvents pageMonetaerenErtrag As New Galnelio.Controls.Panel
+        Friend WithEvents pageMontageplanMehrseitig As New Galnelio.Controls.Panel
+        Friend WithEvents pagePlaeneVorlagen As New Galnelio.Controls.Panel
+        Friend WithEvents pagePraesentationDes As New Galnelio.Controls.Panel
+        Friend WithEvents pageProduktdaten As New Galnelio.Controls.Panel
+        Friend WithEvents pageRente As New Galnelio.Controls.Panel
+        Friend WithEvents pageStrukturdetails As New Galnelio.Controls.Panel
+        Friend WithEvents pageTagesgang As New Galnelio.Controls.Panel
+        Friend WithEvents pageTechnik As New Galnelio.Controls.Panel
+        Friend WithEvents pageTechnikRaumhoehe As New Galnelio.Controls.Panel
+        Friend WithEvents pageTechnischeUeberschreibungen As New Galnelio.Controls.Panel
+        Friend WithEvents pageTitelblatt As New Galnelio.Controls.Panel
+        Friend WithEvents pageVerschattung As New Galnelio.Controls.Panel
+        Friend WithEvents pageVertrag As New Galnelio.Controls.Panel
+        Friend WithEvents pageVertragswerk As New Galnelio.Controls.Panel
+        Friend WithEvents pageWirtschaftlichkeitBesondererAusbauOhneEEG As New Galnelio.Controls.Panel
+
     End Class
 End Namespace
