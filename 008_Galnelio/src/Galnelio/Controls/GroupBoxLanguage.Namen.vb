@@ -25,6 +25,9 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property BackgroundInWhite As Boolean
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguage As String
+
     End Class
 
 End Namespace

@@ -9,6 +9,19 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property ShowUnit As Boolean
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Mask As Globals.Enums.Maske
+            Get
+                Return Me.Maske
+            End Get
+            Set(ByVal value As Globals.Enums.Maske)
+                Me.Maske = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property FormatProvider As System.IFormatProvider
+
     End Class
 
 End Namespace

@@ -9,6 +9,20 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property BorderColor As System.Drawing.Color
 
+        ''' <summary>Editierbar ist das Gegenteil von ReadOnly.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Editierbar As Boolean
+            Get
+                Return Not Me.ReadOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.ReadOnly = Not value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Einheit As String
+
     End Class
 
 End Namespace

@@ -16,6 +16,13 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Die Anzahl der Steuerelemente im Bereich.</summary>
+        Public ReadOnly Property controlCount As Integer
+            Get
+                Return Me.Controls.Count
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -76,5 +76,11 @@ Public Class ToolStripMenuItemLanguage
     ''' <summary>Rahmenart, die der Designer setzt; der Menüpunkt hält sie nur.</summary>
     Public Property BorderStyle As System.Windows.Forms.Border3DStyle
 
+    ''' <summary>
+    ''' Der Schlüssel des Eintrags (der Titel der Registerkarte, für die er steht).
+    ''' </summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Property Key As String
+
 End Class
 End Namespace

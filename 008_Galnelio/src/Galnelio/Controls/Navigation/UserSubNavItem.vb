@@ -840,5 +840,15 @@ Partial Public Class UserSubNavItem
     End Sub
 
 
+    ''' <summary>Ob der Eintrag gewählt ist, wie ItemActive.</summary>
+    Public Property Selected As Boolean
+        Get
+            Return Me.ItemActive
+        End Get
+        Set(ByVal value As Boolean)
+            Me.ItemActive = value
+        End Set
+    End Property
+
 End Class
 End Namespace

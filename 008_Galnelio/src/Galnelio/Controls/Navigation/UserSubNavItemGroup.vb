@@ -355,5 +355,12 @@ Public Class UserSubNavItemGroup
             Me.Dispose()
         End If
     End Sub
+    ''' <summary>Der Schlüssel der Gruppe: ihr Name.</summary>
+    Public ReadOnly Property Key As String
+        Get
+            Return Me.Name
+        End Get
+    End Property
+
 End Class
 End Namespace
