@@ -579,6 +579,12 @@ Namespace Galnelio.Druck
       doPrintRectangle(p_brush, p_rect.X, p_rect.Y, p_rect.Width, p_rect.Height)
     End Sub
 
+    ''' <summary>Füllt das Rechteck mit p_brush und zieht seinen Rand mit p_pen.</summary>
+    Public Sub doPrintRectangle(ByVal p_brush As Brush, ByVal p_pen As Pen, ByVal p_rect As RectangleF)
+      doPrintRectangle(p_brush, p_rect)
+      doPrintRectangle(p_pen, p_rect)
+    End Sub
+
     Public Sub doPrintFillRectangle(ByVal p_brush As Brush, ByVal p_rect As RectangleF)
       doPrintRectangle(p_brush, p_rect)
     End Sub

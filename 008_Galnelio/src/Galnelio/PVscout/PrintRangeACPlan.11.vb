@@ -133,13 +133,13 @@ Partial Public Class PrintRangeACPlan
         Return String.Format(My.Resources.US_Number3, pZahl)
     End Function
     Private Sub WriteKeyValueLine(ByVal key As String, ByVal xPosition2 As Single, ByVal value As String)
-        WriteKeyValueLine(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, True)
+        WriteKeyValue(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, True)
     End Sub
     Private Sub WriteKeyValueLine(ByVal key As String, ByVal xPosition2 As Single, ByVal value As String, ByVal p_boldAndRegular As Boolean, Optional ByVal p_newline As Boolean = True)
         If p_boldAndRegular Then
-            WriteKeyValueLine(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, m_fontArial10Bold, p_newline)
+            WriteKeyValue(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, m_fontArial10Bold, p_newline)
         Else
-            WriteKeyValueLine(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, p_newline)
+            WriteKeyValue(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, p_newline)
         End If
     End Sub
     Private Sub WriteKeyValueLine(ByVal key As String, ByVal xPosition2 As Single, ByVal value As String,
@@ -149,7 +149,7 @@ Partial Public Class PrintRangeACPlan
         If alignment2 = Alignment.RechtsMitte Then
             xPosition2 -= PrintEngine.MeasureString(value, m_fontArial10Regular).Width
         End If
-        WriteKeyValueLine(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, p_newline)
+        WriteKeyValue(m_CursorX, key, xPosition2, value, m_CursorY, m_fontArial10Regular, p_newline)
     End Sub
 
     Private Sub setAktuellenStyle(ByVal p_foreColor As Color, ByVal p_font As Font)
