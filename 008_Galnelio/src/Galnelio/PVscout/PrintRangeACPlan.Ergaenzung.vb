@@ -10,6 +10,20 @@ Namespace Galnelio.PVscout
             Return p_mm
         End Function
 
+        ''' <summary>
+        ''' Die ganze Seite in Millimetern (Breite und Höhe nach der Ausrichtung), wie PaperSize_mm.
+        ''' </summary>
+        Private Function getGesamtBreite() As Size
+            Return Me.PaperSize_mm
+        End Function
+
+        ''' <summary>True, wenn der Plan im Querformat gedruckt wird, wie Querformat.</summary>
+        Private ReadOnly Property IsQuerformat As Boolean
+            Get
+                Return Me.Querformat
+            End Get
+        End Property
+
     End Class
 
 End Namespace
