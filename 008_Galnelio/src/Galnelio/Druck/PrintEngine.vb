@@ -707,6 +707,23 @@ Namespace Galnelio.Druck
       m_g.RotateTransform(p_angle)
     End Sub
 
+    ''' <summary>Die Standardränder der Seite, wie DefaultBorder_mm.</summary>
+    Public Sub doGetDefaultBorder(ByRef r_borderLeft_mm As Single, ByRef r_borderTop_mm As Single, ByRef r_borderRight_mm As Single, ByRef r_borderBottom_mm As Single)
+      DefaultBorder_mm(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
+    End Sub
+
+    ''' <summary>Der Bereich ohne das Gedruckte links/oben, wie transformRectangleF.</summary>
+    Public Function verkleinereBereich(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+      Return transformRectangleF(p_rect, p_dx, p_dy)
+    End Function
+
+    ''' <summary>Schreibt p_text in der Farbe p_color in das Rechteck, wie doPrintText.</summary>
+    Public Sub TextRectangle(ByVal p_text As String, ByVal p_font As Font, ByVal p_color As Color, ByVal p_rect As RectangleF, ByVal p_Alignment As Alignment)
+      Using p_brush As New SolidBrush(p_color)
+        doPrintText(p_text, p_font, p_brush, p_rect, p_Alignment)
+      End Using
+    End Sub
+
     ''' <summary>
     ''' Verschiebt das Rechteck um p_dx/p_dy nach rechts/unten und verkleinert es um dasselbe.
     ''' </summary>
