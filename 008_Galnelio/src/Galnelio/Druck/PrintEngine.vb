@@ -478,6 +478,16 @@ Namespace Galnelio.Druck
       zeichneText(p_text, p_font, Brushes.Black, textRechteck(p_text, p_font, p_rect), p_format)
     End Sub
 
+    ''' <summary>Schreibt p_text mit p_format in das Rechteck, wie doPrintText.</summary>
+    Public Sub doPrintString(ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_format As StringFormat)
+      doPrintText(p_text, p_font, p_rect, p_format)
+    End Sub
+
+    ''' <summary>Die Größe, die p_text in p_font braucht, wie MeasureString.</summary>
+    Public Function LineSize(ByVal p_text As String, ByVal p_font As Font) As SizeF
+      Return MeasureString(p_text, p_font)
+    End Function
+
     ''' <summary>
     ''' Druckt den Text und gibt seine Größe zurück.
     ''' </summary>
