@@ -155,4 +155,14 @@ Partial Class FrmAusdruckErweiterung
         InitializeComponent()
     End Sub
 
+    ''' <summary>Das Bild des Platzes p_index (1 bis 16), wie getPictureBoxByIndex.</summary>
+    Private Function getBild(ByVal p_index As Integer) As Galnelio.Controls.PictureBox
+        Return getPictureBoxByIndex(p_index)
+    End Function
+
+    ''' <summary>Die Beschreibung des Bildes am Platz p_index (1 bis 16), wie getTextBoxByIndex.</summary>
+    Private Function getBilderText(ByVal p_index As Integer) As Galnelio.Controls.TextBox
+        Return getTextBoxByIndex(p_index)
+    End Function
+
 End Class
