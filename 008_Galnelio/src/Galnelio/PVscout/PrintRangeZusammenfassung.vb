@@ -413,6 +413,11 @@ Namespace Galnelio.PVscout
 #End Region
 
 
+        ''' <summary>True, wenn Seitenanzahlen vorgegeben sind, wie PrintEngine.MultiSeitenDruck.</summary>
+        Private Function isMultiSeitenDruck() As Boolean
+            Return Galnelio.PVscout.PrintEngine.MultiSeitenDruck()
+        End Function
+
     End Class
 
 End Namespace
