@@ -418,6 +418,22 @@ Namespace Galnelio.PVscout
             Return Galnelio.PVscout.PrintEngine.MultiSeitenDruck()
         End Function
 
+        ''' <summary>
+        ''' Der Bereich, um p_dx/p_dy nach rechts/unten verschoben und um dasselbe verkleinert, wie
+        ''' PrintEngine.transformRectangleF (so rufen ihn die Teile der Zusammenfassung).
+        ''' </summary>
+        Private Function VerschiebeBereich(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return Me.PrintEngine.transformRectangleF(p_printingArea, p_dx, p_dy)
+        End Function
+
+        Private Function printingArea_verschieben(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
+        Private Function OffsetArea(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
     End Class
 
 End Namespace
