@@ -344,5 +344,10 @@ Partial Public Class PrintRangeDachzeichnung
     End Sub
 
 #End Region
+
+    ''' <summary>Die Größe, die p_text in p_font bei der Breite p_width braucht, wie MeasureString.</summary>
+    Private Function getTextDimension(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_text As String, ByVal p_font As Font, ByVal p_width As Single) As SizeF
+        Return p_printEngine.MeasureString(p_text, p_font, p_width)
+    End Function
 End Class
 End Namespace
