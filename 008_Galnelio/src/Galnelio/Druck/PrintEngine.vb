@@ -478,6 +478,16 @@ Namespace Galnelio.Druck
       zeichneText(p_text, p_font, Brushes.Black, textRechteck(p_text, p_font, p_rect), p_format)
     End Sub
 
+    ''' <summary>Schreibt p_text mit p_format in das Rechteck, wie doPrintText.</summary>
+    Public Sub doPrintString(ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_format As StringFormat)
+      doPrintText(p_text, p_font, p_rect, p_format)
+    End Sub
+
+    ''' <summary>Die Größe, die p_text in p_font braucht, wie MeasureString.</summary>
+    Public Function LineSize(ByVal p_text As String, ByVal p_font As Font) As SizeF
+      Return MeasureString(p_text, p_font)
+    End Function
+
     ''' <summary>
     ''' Druckt den Text und gibt seine Größe zurück.
     ''' </summary>
@@ -577,6 +587,12 @@ Namespace Galnelio.Druck
 
     Public Sub doPrintRectangle(ByVal p_brush As Brush, ByVal p_rect As RectangleF)
       doPrintRectangle(p_brush, p_rect.X, p_rect.Y, p_rect.Width, p_rect.Height)
+    End Sub
+
+    ''' <summary>Füllt das Rechteck mit p_brush und zieht seinen Rand mit p_pen.</summary>
+    Public Sub doPrintRectangle(ByVal p_brush As Brush, ByVal p_pen As Pen, ByVal p_rect As RectangleF)
+      doPrintRectangle(p_brush, p_rect)
+      doPrintRectangle(p_pen, p_rect)
     End Sub
 
     Public Sub doPrintFillRectangle(ByVal p_brush As Brush, ByVal p_rect As RectangleF)
@@ -699,6 +715,23 @@ Namespace Galnelio.Druck
     Public Sub RotateTransform(ByVal p_angle As Single)
       If m_g Is Nothing Then Return
       m_g.RotateTransform(p_angle)
+    End Sub
+
+    ''' <summary>Die Standardränder der Seite, wie DefaultBorder_mm.</summary>
+    Public Sub doGetDefaultBorder(ByRef r_borderLeft_mm As Single, ByRef r_borderTop_mm As Single, ByRef r_borderRight_mm As Single, ByRef r_borderBottom_mm As Single)
+      DefaultBorder_mm(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
+    End Sub
+
+    ''' <summary>Der Bereich ohne das Gedruckte links/oben, wie transformRectangleF.</summary>
+    Public Function verkleinereBereich(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+      Return transformRectangleF(p_rect, p_dx, p_dy)
+    End Function
+
+    ''' <summary>Schreibt p_text in der Farbe p_color in das Rechteck, wie doPrintText.</summary>
+    Public Sub TextRectangle(ByVal p_text As String, ByVal p_font As Font, ByVal p_color As Color, ByVal p_rect As RectangleF, ByVal p_Alignment As Alignment)
+      Using p_brush As New SolidBrush(p_color)
+        doPrintText(p_text, p_font, p_brush, p_rect, p_Alignment)
+      End Using
     End Sub
 
     ''' <summary>

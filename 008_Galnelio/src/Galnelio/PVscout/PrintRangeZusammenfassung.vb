@@ -413,6 +413,31 @@ Namespace Galnelio.PVscout
 #End Region
 
 
+        ''' <summary>True, wenn Seitenanzahlen vorgegeben sind, wie PrintEngine.MultiSeitenDruck.</summary>
+        Private Function isMultiSeitenDruck() As Boolean
+            Return Galnelio.PVscout.PrintEngine.MultiSeitenDruck()
+        End Function
+
+        ''' <summary>
+        ''' Der Bereich, um p_dx/p_dy nach rechts/unten verschoben und um dasselbe verkleinert, wie
+        ''' PrintEngine.transformRectangleF (so rufen ihn die Teile der Zusammenfassung).
+        ''' </summary>
+        Private Function VerschiebeBereich(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return Me.PrintEngine.transformRectangleF(p_printingArea, p_dx, p_dy)
+        End Function
+
+        Private Function printingArea_verschieben(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
+        Private Function doAddSpace(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
+        Private Function OffsetArea(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
     End Class
 
 End Namespace
