@@ -370,6 +370,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Wind_AluGrid100() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Wind_AluGrid100", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
         Friend ReadOnly Property Einlagig() As System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("Einlagig", resourceCulture), System.Drawing.Bitmap)
