@@ -542,6 +542,162 @@ Partial Public Module ModPVscout
         Return p_Garleren.ManuelleanzahlModulbuegel
     End Function
 
+    ''' <summary>
+    ''' Das Gestellsystem, das die Oberfläche des Gestellsystemdialogs beschreibt, neu aus ihren Werten
+    ''' erzeugt (erstelleGestellsystemVonGUI); so wird mit einer eigenen Kopie weitergearbeitet.
+    ''' </summary>
+    Private Function Klone(ByVal p_Oberflaeche As Object, ByVal p_DatenVonOberflaecheUebernehmen As Boolean) As Object
+        Return CType(p_Oberflaeche, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(p_DatenVonOberflaecheUebernehmen)
+    End Function
+
+    ''' <summary>
+    ''' Das System eines Gestellsystems: seine Klasse (mit oder ohne Namensraum), die Variante: der Text,
+    ''' den das System von sich gibt (ohne eigenen Text wieder die Klasse).
+    ''' </summary>
+    Private Function GetSystemName(ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem, ByVal p_MitNamensraum As Boolean) As String
+        If p_MitNamensraum Then Return p_Gestellsystem.GetType().FullName
+        Return p_Gestellsystem.GetType().Name
+    End Function
+
+    Private Function GetVariantenName(ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem, ByVal p_MitNamensraum As Boolean) As String
+        Dim text As String = p_Gestellsystem.ToString()
+        If Not p_MitNamensraum AndAlso text = p_Gestellsystem.GetType().FullName Then Return p_Gestellsystem.GetType().Name
+        Return text
+    End Function
+
+    ''' <summary>Ob das Gestellsystem (die Berechnung) eines Systems in seiner Trapezblech-Ausführung liegt (TrapezAktiv); Systeme ohne sie nicht.</summary>
+    Private Function IstTrapezAktiv(ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem) As Boolean
+        Dim gestellsystem As Object = GetGestellsystem(p_System)
+        If gestellsystem Is Nothing Then Return False
+        Dim eigenschaft As System.Reflection.PropertyInfo = gestellsystem.GetType().GetProperty("TrapezAktiv")
+        If eigenschaft Is Nothing Then Return False
+        Return CBool(eigenschaft.GetValue(gestellsystem, Nothing))
+    End Function
+
+    Private Function GetTrapezTypCalnovia(ByVal p_System As PVscout.BaseGestellsystem.Calnovia) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypLANNELIA(ByVal p_System As PVscout.BaseGestellsystem.LANNELIA) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypRallaTix(ByVal p_System As PVscout.BaseGestellsystem.RallaTix) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    ''' <summary>Bei Lanvotra das Befestigungselement für Trapezblech, das das System selbst wählt.</summary>
+    Private Function GetTrapezTypLanvotra(ByVal p_System As PVscout.BaseGestellsystem.Lanvotra) As Global.Lanvotra.Typ.BefestigungselementBfmTrapez
+        Return p_System.BefestigungselementBfmTrapez
+    End Function
+
+    Private Function GetTrapezTypMiveTro(ByVal p_System As PVscout.BaseGestellsystem.MiveTro) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypIXRATEC(ByVal p_System As PVscout.BaseGestellsystem.IXRATEC) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypWelvinex(ByVal p_System As PVscout.BaseGestellsystem.welvinex) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypZenlalio(ByVal p_System As PVscout.BaseGestellsystem.Zenlalio) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    Private Function GetTrapezTypElmenia(ByVal p_System As PVscout.BaseGestellsystem.elmenia) As Boolean
+        Return IstTrapezAktiv(p_System)
+    End Function
+
+    ''' <summary>Die Art des Flachdachsystems: aufgeständert oder nicht.</summary>
+    Private Function GetFlachdachTyp(ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem) As Boolean
+        Return p_System.istAufstaenderung()
+    End Function
+
+    ''' <summary>Der Aufständerungswinkel eines SingleFix; 0: keiner gesetzt.</summary>
+    Private Function GetNeigungswinkel(ByVal p_SingleFix As PVscout.Gestellsystem.Calnovia.SingleFix) As Decimal
+        Return CType(p_SingleFix, Galnelio.Interface.Gestellsystem.IGestellsystem).Aufstaenderungswinkel_Grad
+    End Function
+
+    Private Function HatWert(ByVal p_Winkel As Decimal) As Boolean
+        Return p_Winkel <> 0D
+    End Function
+
+    Private Function IstUngleich(ByVal p_A As Decimal, ByVal p_B As Decimal) As Boolean
+        Return p_A <> p_B
+    End Function
+
+    ''' <summary>Das Klemmsystem eines Calnovia-Gestells (sein Textschlüssel).</summary>
+    Private Function GetCalnoviaSystemCode(ByVal p_System As PVscout.BaseGestellsystem.Calnovia) As String
+        If p_System.Klemmsystem Is Nothing Then Return String.Empty
+        Return p_System.Klemmsystem.TextKey
+    End Function
+
+    ''' <summary>Ob zwei Velterex-Gestelle in den Einstellungen gleich sind, die der Dialog setzt.</summary>
+    Private Function IstGleichesVelterexSystem(ByVal p_Alt As PVscout.BaseGestellsystem.Velterex, ByVal p_Neu As PVscout.BaseGestellsystem.Velterex) As Boolean
+        Return p_Alt.Schienenfarbe = p_Neu.Schienenfarbe AndAlso
+            p_Alt.Kreuzverbund = p_Neu.Kreuzverbund AndAlso
+            p_Alt.SchienenKlemmenTyp = p_Neu.SchienenKlemmenTyp AndAlso
+            p_Alt.MaterialDachkonstruktion = p_Neu.MaterialDachkonstruktion AndAlso
+            p_Alt.Kantenschutz = p_Neu.Kantenschutz AndAlso
+            Object.Equals(p_Alt.Dachbefestigung, p_Neu.Dachbefestigung)
+    End Function
+
+    Private Sub LoescheModulfelder(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.deleteAllModulFields()
+    End Sub
+
+    Private Sub LoescheBelegung(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.LoescheModule()
+    End Sub
+
+    Private Sub SetzeNeuberechnung(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Notwendig As Boolean)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.StatikNeuBerechnenNotwendig = p_Notwendig
+    End Sub
+
+    ''' <summary>Die Nachberechnung des Dachs verwerfen und (p_NeuBerechnen) neu rechnen.</summary>
+    Private Sub BerechneNeu(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_zeigeKeineMeldungAn As Boolean, ByVal p_NeuBerechnen As Boolean)
+        If p_Zeichenflaeche Is Nothing Then Return
+        p_Zeichenflaeche.LoescheDachnachberechung(p_zeigeKeineMeldungAn, p_NeuBerechnen)
+    End Sub
+
+    ''' <summary>Eine Meldung ins Protokoll (die Konsole) schreiben; ohne Fehler und Text nichts.</summary>
+    Private Sub SchreibeProtokoll(ByVal p_Fehler As Exception, ByVal p_Text As String)
+        If p_Fehler Is Nothing AndAlso String.IsNullOrEmpty(p_Text) Then Return
+        Console.WriteLine(p_Text & If(p_Fehler Is Nothing, "", p_Fehler.Message & p_Fehler.StackTrace))
+    End Sub
+
+    ''' <summary>Die Standardränder des Dachs für die Dachart und das neue Gestellsystem.</summary>
+    Private Sub PasseGestellsystemAn(ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem)
+        If p_Dach Is Nothing Then Return
+        p_Dach.setzeStandardDachRand(p_Dachart, p_System)
+    End Sub
+
+    Private Sub AktualisiereZeichnung(ByVal p_Zeichnung As Galnelio.Dachzeichnung.UserRoofComplete)
+        If p_Zeichnung Is Nothing Then Return
+        p_Zeichnung.AktualisiereAnsicht()
+    End Sub
+
+    ''' <summary>Die Dachansicht im aktuellen Modus neu aufbauen (p_Wechseln: auch wenn er gleich bleibt, neu setzen).</summary>
+    Private Sub WechsleModus(ByVal p_Ansicht As GUI.PVGenerator.UserDachZeichnung, ByVal p_Modus As Galnelio.Dachzeichnung.enumDachModus, ByVal p_mitDlgAnzeigen As Boolean)
+        If p_Ansicht Is Nothing Then Return
+        SetDachModus(GetZeichenflaeche(GetZeichnung(p_Ansicht)), p_Modus)
+        p_Ansicht.WelvotiaAufDachmodusAenderungReagiert(p_Modus, p_mitDlgAnzeigen)
+    End Sub
+
+    ''' <summary>Die Schaltflächen des Dachzeichnungsmenüs zum Setzen der Module für das Gestellsystem (das Modul braucht es dafür nicht).</summary>
+    Private Sub AktualisiereMenue(ByVal p_Menue As GUI.PVGenerator.UserMenuDachzeichnung, ByVal p_Gestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem, ByVal p_PVModul As Galnelio.Interface.Elektrik.IPVModul, ByVal p_System As PVscout.Dachzeichnung.BaseGestellsystem)
+        If p_Menue Is Nothing Then Return
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = GetGlobaleDachdaten()
+        p_Menue.AktiviereButtonsFuerModulplatzieren(p_Gestellsystem, If(dach Is Nothing, Nothing, dach.DachKonstruktion), p_System)
+    End Sub
+
 #End Region
+
 
 End Module

@@ -7,4 +7,5 @@ Public Enum enumDachModus
     SeitenAnsicht
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
+    GRUNDFLAECHE
 End Enum
