@@ -90,7 +90,7 @@ Partial Public Class FrmAngebotdaten
     Private Sub initSucheUndFilterHandler()
 
         ' ENTER kann benutzt werden um zu suchen
-        AddHandler upSuche.txtSuche.KeyUp, AddressOf SucheKeyUp
+        AddHandler upSuche.tb_Suchobjekt.KeyUp, AddressOf SucheKeyUp
 
         ' Button btnStartSuche kann benutzt werden um zu suchen
         AddHandler upSuche.btnStartSuche.Click, AddressOf StarteSuche

@@ -41,28 +41,28 @@ Partial Public Class FrmAngebotdaten
 
     Private Sub fillListviewNachFilter(ByVal sender As Object, ByVal e As EventArgs)
         ' ALLE shows the loaded list; any other group fetches that group's articles.
-        If Me.m_cbxGruppe.SelectedValue IsNot Nothing AndAlso Me.m_cbxGruppe.SelectedValue <> Galnelio.Typ.ArtikelGruppe.ALLE Then
-            fillListView(Me.m_lvArtikelliste, ModPVscout.g_dlgMain_HoleArtiekelmitArtikelgruppe(DirectCast(Me.m_cbxGruppe.SelectedValue, Galnelio.Typ.ArtikelGruppe), False))
-        ElseIf Me.m_cbxGruppe.SelectedValue = Galnelio.Typ.ArtikelGruppe.ALLE Then
-            fillListView(Me.m_lvArtikelliste, m_ArtikelListe)
+        If Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedValue IsNot Nothing AndAlso Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedValue <> Galnelio.Typ.ArtikelGruppe.ALLE Then
+            fillListView(Me.lvListeOverview, ModPVscout.g_dlgMain_HoleArtiekelmitArtikelgruppe(DirectCast(Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedValue, Galnelio.Typ.ArtikelGruppe), False))
+        ElseIf Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedValue = Galnelio.Typ.ArtikelGruppe.ALLE Then
+            fillListView(Me.lvListeOverview, m_ArtikelListe)
         End If
     End Sub
 
     Public Sub StarteSuche(ByVal sender As Object, ByVal e As EventArgs)
         Dim m_ArtikelListeNeu As List(Of Galnelio.Artikel.Artikel)
         'Wenn das Textfeld leer ist und man versucht es zu suchen kommt NullReferenzException
-        If Not Me.m_Suchcontrol.m_tbxSuche.Text = String.Empty Then
+        If Not Me.upSuche.tb_Suchobjekt.Text = String.Empty Then
 
-            m_ArtikelListeNeu = DirectCast(Me.m_Suchcontrol, UserpartArtikelsuche).Suche(Me.m_ArtikelListe)
+            m_ArtikelListeNeu = DirectCast(Me.upSuche, UserpartArtikelsuche).Suche(Me.m_ArtikelListe)
         Else
             Return
         End If
-        fillListView(Me.m_lvArtikelliste, m_ArtikelListeNeu)
+        fillListView(Me.lvListeOverview, m_ArtikelListeNeu)
         ' The handler is detached while the group text is reset so the reset does not refill the
         ' list and replace the search result.
-        RemoveHandler Me.m_cbxGruppe.SelectedIndexChanged, New Galnelio.Controls.ComboBoxLanguage.SelectedIndexChangedEventHandler(AddressOf fillListviewNachFilter)
-        Me.m_cbxGruppe.ResetText()
-        AddHandler Me.m_cbxGruppe.SelectedIndexChanged, New Galnelio.Controls.ComboBoxLanguage.SelectedIndexChangedEventHandler(AddressOf fillListviewNachFilter)
+        RemoveHandler Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedIndexChanged, New Galnelio.Controls.ComboBoxLanguage.SelectedIndexChangedEventHandler(AddressOf fillListviewNachFilter)
+        Me.upProduktgruppenfilter.cbArtikelgruppenfilter.ResetText()
+        AddHandler Me.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedIndexChanged, New Galnelio.Controls.ComboBoxLanguage.SelectedIndexChangedEventHandler(AddressOf fillListviewNachFilter)
         Return
     End Sub
 
@@ -77,9 +77,9 @@ Partial Public Class FrmAngebotdaten
         Dim lstrBenutzerartikelnummer As String
         ' Without an article the fields fall back to an empty own number, price 0 and available.
         If p_Artikel Is Nothing Then
-            Me.m_tbxBenutzerartikelnummer.Text = String.Empty
-            Me.m_tbxPreis.Text = CStr(0)
-            Me.m_cbxVerfuegbar.setSelected(Galnelio.Typ.Entscheidung.JA)
+            Me.tb_Artikelnummer.Text = String.Empty
+            Me.tb_Preis.Text = CStr(0)
+            Me.cbVerfuegbar.setSelected(Galnelio.Typ.Entscheidung.JA)
         Else
             lstrBenutzerartikelnummer = BenutzerArtikelnummernKonverter.getBenutzerArtikelnummer(p_Artikel.Artikelnummer, "")
             If lstrBenutzerartikelnummer = p_Artikel.Artikelnummer Then
@@ -87,10 +87,10 @@ Partial Public Class FrmAngebotdaten
 
             End If
 
-            Me.m_tbxBenutzerartikelnummer.Text = lstrBenutzerartikelnummer
-            Me.m_tbxPreis.Text = CStr(p_Artikel.PreisFuerErstellung)
-            Me.m_tbxArtikelDescription1.Text = p_Artikel.getBeschreibung1()
-            Me.m_cbxVerfuegbar.setSelected(IIf(p_Artikel.ArtikelIstVerfuegbar, Galnelio.Typ.Entscheidung.JA, Galnelio.Typ.Entscheidung.NEIN))
+            Me.tb_Artikelnummer.Text = lstrBenutzerartikelnummer
+            Me.tb_Preis.Text = CStr(p_Artikel.PreisFuerErstellung)
+            Me.labBeschreibung.Text = p_Artikel.getBeschreibung1()
+            Me.cbVerfuegbar.setSelected(IIf(p_Artikel.ArtikelIstVerfuegbar, Galnelio.Typ.Entscheidung.JA, Galnelio.Typ.Entscheidung.NEIN))
         End If
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class FrmAngebotdaten
             If lArtikel.Artikelnummer = Me.m_EditingArtikel.Artikelnummer Then
                 Continue For
             End If
-            If lArtikel.Artikelnummer = Me.m_tbxBenutzerartikelnummer.Text Then
+            If lArtikel.Artikelnummer = Me.tb_Artikelnummer.Text Then
                 Return True
             End If
         Next
@@ -120,15 +120,15 @@ Partial Public Class FrmAngebotdaten
         Dim lIntSelectedArtikelIndex As Integer
 
         ' Continues when exactly one row is selected or a non-negative index is passed.
-        If Not Me.m_lvArtikelliste.SelectedItems.Count = 1 Then
+        If Not Me.lvListeOverview.SelectedItems.Count = 1 Then
             If Not selectedArtikelIndex >= 0 Then
                 Return -1
             End If
         End If
 
-        If Me.m_tbxPreis.Text = String.Empty Then
+        If Me.tb_Preis.Text = String.Empty Then
             Return -2
-        ElseIf Not IsNumeric(Me.m_tbxPreis.Text) Then
+        ElseIf Not IsNumeric(Me.tb_Preis.Text) Then
             Return -2
         End If
 
@@ -141,13 +141,13 @@ Partial Public Class FrmAngebotdaten
         lIntSelectedArtikelIndex = Me.m_ArtikelListe.FindLastIndex(Function(lArtikel) lArtikel.Artikelnummer = Me.m_EditingArtikel.Artikelnummer)
 
         ' Only an own number that differs from the article number is recorded.
-        If Not Me.m_EditingArtikel.Artikelnummer = Me.m_tbxBenutzerartikelnummer.Text Then
-            addOrSetToBenutzerartikelnummer(Me.m_EditingArtikel.Artikelnummer, Me.m_tbxBenutzerartikelnummer.Text)
+        If Not Me.m_EditingArtikel.Artikelnummer = Me.tb_Artikelnummer.Text Then
+            addOrSetToBenutzerartikelnummer(Me.m_EditingArtikel.Artikelnummer, Me.tb_Artikelnummer.Text)
         End If
 
-        Me.m_EditingArtikel.setPreisFuerErstellung(DirectCast(Me.m_tbxPreis, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsDecimal(0))
+        Me.m_EditingArtikel.setPreisFuerErstellung(DirectCast(Me.tb_Preis, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsDecimal(0))
 
-        Me.m_EditingArtikel.setArtikelIstVerfuegbar(Me.m_cbxVerfuegbar.getSelected() = Galnelio.Typ.Entscheidung.JA)
+        Me.m_EditingArtikel.setArtikelIstVerfuegbar(Me.cbVerfuegbar.getSelected() = Galnelio.Typ.Entscheidung.JA)
 
         If lIntSelectedArtikelIndex <> -1 Then
             Me.m_ArtikelListe(lIntSelectedArtikelIndex) = Me.m_EditingArtikel
@@ -166,9 +166,9 @@ Partial Public Class FrmAngebotdaten
 
         ' A passed index takes precedence; otherwise exactly one row must be selected.
         If selectedArtikelIndex >= 0 Then
-            lSelectedItem = Me.m_lvArtikelliste.Items(selectedArtikelIndex)
+            lSelectedItem = Me.lvListeOverview.Items(selectedArtikelIndex)
         Else
-            lSelectedItem = Me.m_lvArtikelliste.SelectedItems(0)
+            lSelectedItem = Me.lvListeOverview.SelectedItems(0)
         End If
 
         lIntListviewIndex = lSelectedItem.Index
@@ -184,14 +184,14 @@ Partial Public Class FrmAngebotdaten
             .Add(Me.m_EditingArtikel.Hersteller)
             .Add(Me.m_EditingArtikel.getBeschreibung1())
             .Add(Me.m_EditingArtikel.Artikelnummer)
-            .Add(Me.m_tbxBenutzerartikelnummer.Text)
+            .Add(Me.tb_Artikelnummer.Text)
             .Add(Me.m_EditingArtikel.PreisFuerErstellung.ToString() & "€")
 
             .Add(IIf(Me.m_EditingArtikel.ArtikelIstVerfuegbar, Galnelio.Sprache.Sprache.getText("TxtVerfuegbar"), Galnelio.Sprache.Sprache.getText("TxtNichtVerfuegbar")))
         End With
 
         ' The row is replaced in place, so its position in the list stays the same.
-        Me.m_lvArtikelliste.Items(lSelectedItem.Index) = lNewItem
+        Me.lvListeOverview.Items(lSelectedItem.Index) = lNewItem
 
         Return lIntListviewIndex
     End Function

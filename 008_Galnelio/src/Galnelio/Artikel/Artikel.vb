@@ -107,6 +107,32 @@ Namespace Galnelio.Artikel
             Return Artikelnummer
         End Function
 
+        ''' <summary>Der Preis, mit dem der Artikel ins Angebot geht (Preis), unter den Namen der Angebotsdaten.</summary>
+        Public Property PreisFuerErstellung As Decimal
+            Get
+                Return Preis
+            End Get
+            Set(value As Decimal)
+                Preis = value
+            End Set
+        End Property
+
+        Public Function getPreis() As Decimal
+            Return Preis
+        End Function
+
+        Public Sub setPreisFuerErstellung(ByVal p_Preis As Decimal)
+            Preis = p_Preis
+        End Sub
+
+        Public Function getVerfuegbar() As Boolean
+            Return ArtikelIstVerfuegbar
+        End Function
+
+        Public Sub setArtikelIstVerfuegbar(ByVal p_Verfuegbar As Boolean)
+            ArtikelIstVerfuegbar = p_Verfuegbar
+        End Sub
+
         ''' <summary>Die Artikelnummer (unter den Namen der Exporte und Masken).</summary>
         Public Property ArtNr As String
             Get
