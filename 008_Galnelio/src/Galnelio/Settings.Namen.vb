@@ -151,5 +151,59 @@ Namespace Galnelio
 
         Public Property WIN32_PROXY_Domain As String
 
+        ''' <summary>
+        ''' Die sechs Spalten des CSV-Stücklistenexports in ihrer Reihenfolge (die Textschlüssel der Spalten 1 bis 6)
+        ''' und das Trennzeichen, unter den Namen, unter denen ModPVscout.14 sie liest.
+        ''' </summary>
+        Public ReadOnly Property ZeichenkombinationAnfang As String
+            Get
+                Return StuecklisteSpalte1
+            End Get
+        End Property
+
+        Public ReadOnly Property Menge As String
+            Get
+                Return StuecklisteSpalte2
+            End Get
+        End Property
+
+        Public ReadOnly Property Einheit As String
+            Get
+                Return StuecklisteSpalte3
+            End Get
+        End Property
+
+        Public ReadOnly Property Beschreibung As String
+            Get
+                Return StuecklisteSpalte4
+            End Get
+        End Property
+
+        Public ReadOnly Property Leistung As String
+            Get
+                Return StuecklisteSpalte5
+            End Get
+        End Property
+
+        Public ReadOnly Property ArtikelgruppeCSVExport As String
+            Get
+                Return StuecklisteSpalte6
+            End Get
+        End Property
+
+        Public ReadOnly Property DecimalnummerCSVExport As String
+            Get
+                Return StandardTrennzeichenStueckliste
+            End Get
+        End Property
+
+        ''' <summary>Der Ordner der Anwenderdaten (mit Trennzeichen am Ende), in dem die Einstellungen und die lokalen Datenbanken liegen.</summary>
+        Public Function getPath() As String
+            Return GetPfad()
+        End Function
+
+        ''' <summary>Der Expertenmodus der PV-Modulauswahl (gespeicherter Filter als Vorgabe); ohne Einstellung aus.</summary>
+        Public Property ExpertenMode As Boolean
+
     End Class
 End Namespace

@@ -272,5 +272,29 @@ Namespace Galnelio.Kontakt
             End Get
         End Property
 
+        ''' <summary>Die Bezeichnung der Liste: Nachname, Vorname.</summary>
+        <XmlIgnore()> _
+        Public ReadOnly Property NachnameVorname() As String
+            Get
+                If String.IsNullOrEmpty(m_VorName) Then Return m_NachName
+                Return m_NachName & ", " & m_VorName
+            End Get
+        End Property
+
+        <XmlIgnore()> _
+        Public ReadOnly Property Tel() As String
+            Get
+                Return m_Telefon
+            End Get
+        End Property
+
+        ''' <summary>Der Vermittler des Auftrags, wie die ERP-Übernahme ihn setzt (gehalten).</summary>
+        <XmlIgnore()> _
+        Public Property Referee As Object
+
+        Public Function Clone() As Object
+            Return New Ansprechpartner(m_VorName, m_NachName, m_Telefon, m_Mobil, m_Email)
+        End Function
+
     End Class
 End Namespace

@@ -492,5 +492,27 @@ Public Class Kontakt
         End Set
     End Property
 
+    ''' <summary>Nachname (Name) und E-Mail (Email) unter den Namen der ERP-Übernahme.</summary>
+    Public Property Nachname() As String
+        Get
+            Return Me.Name
+        End Get
+        Set(ByVal value As String)
+            Me.Name = value
+        End Set
+    End Property
+
+    Public Property EMail1() As String
+        Get
+            Return Me.Email
+        End Get
+        Set(ByVal value As String)
+            Me.Email = value
+        End Set
+    End Property
+
+    ''' <summary>Die Hausnummer, wie die ERP-Übernahme sie getrennt von der Straße liefert (gehalten).</summary>
+    Public Property Hausnummer As String
+
 End Class
 End Namespace

@@ -381,5 +381,24 @@ Namespace Galnelio.Kontakt
             Return Me.Ort
         End Function
 
+        ''' <summary>Titel und PLZ (Postleitzahl) unter den Namen der Kundenliste.</summary>
+        Public Property Title() As String
+            Get
+                Return Me.Titel
+            End Get
+            Set(ByVal value As String)
+                Me.Titel = value
+            End Set
+        End Property
+
+        Public Property PLZ() As String
+            Get
+                Return Me.Postleitzahl
+            End Get
+            Set(ByVal value As String)
+                Me.Postleitzahl = value
+            End Set
+        End Property
+
     End Class
 End Namespace

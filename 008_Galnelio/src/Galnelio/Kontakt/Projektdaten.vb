@@ -483,6 +483,20 @@ Public Class Projektdaten : Inherits Kontakt
 		End Set
 	End Property
 
+	''' <summary>Der Zeitpunkt der letzten Änderung (DatumAenderung).</summary>
+	Public Property LetzteAenderung() As DateTime
+		Get
+			Return Me.DatumAenderung
+		End Get
+		Set(ByVal value As DateTime)
+			Me.DatumAenderung = value
+		End Set
+	End Property
+
+	''' <summary>Kundennummer des Projektkunden und Kommission des Auftrags, wie die Übernahmen sie setzen (gehalten).</summary>
+	Public Property Kundennummer As String
+	Public Property Kommission As Object
+
 	Public Property Blitzschutz() As Boolean
 		Get
 			Return Me.BlitzschutzVorhanden
