@@ -160,7 +160,7 @@ Public Class Konverter
 
     End Function
 
-    Public Shared Function erzeugeStatikDachAusDachzeichnung(ByVal dz As PVscout.Dachzeichnung.DatenDachzeichnung) As Galnelio.Interface.Statik.IDach
+    Public Shared Function erzeugeStatikDachAusDachzeichnung(ByVal dz As Global.PVscout.Dachzeichnung.DatenDachzeichnung) As Galnelio.Interface.Statik.IDach
 
         Dim _dachtyp As Galnelio.Typ.Statik.Dachtyp
 
@@ -171,7 +171,7 @@ Public Class Konverter
         ' A missing drawing is replaced by a default one, so all values below fall back to its
         ' defaults.
         If dz Is Nothing Then
-            dz = New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dz = New Global.PVscout.Dachzeichnung.DatenDachzeichnung()
         End If
 
         ' Millimetres to metres, e.g. 12500 mm becomes 12.5 m.
@@ -397,7 +397,7 @@ Public Class Konverter
     ''' <summary>
     ''' Rückgabe Tuple[SchneelastAmBoden_kn_pro_m2,Winddruck_in_kN_pro_m2]
     ''' </summary>
-    Public Shared Function getSchneeLastAmBodenUndWindlast_kN_pro_m2(ByVal p_projekt As Projekt, ByVal dz As PVscout.Dachzeichnung.DatenDachzeichnung) As Tuple(Of Decimal, Decimal)
+    Public Shared Function getSchneeLastAmBodenUndWindlast_kN_pro_m2(ByVal p_projekt As Projekt, ByVal dz As Global.PVscout.Dachzeichnung.DatenDachzeichnung) As Tuple(Of Decimal, Decimal)
         Dim result As Tuple(Of Decimal, Decimal)
 
         ' Without a project, both loads are 0.
