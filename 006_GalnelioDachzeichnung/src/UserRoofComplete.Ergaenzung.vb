@@ -574,6 +574,19 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
+    ''' <summary>Die Daten des gewählten (gezeichneten) Dachs (DatenZeichnung) und seine Zeichenfläche (RoofElemente1), unter den Namen der Modulwahl (ModPVscout).</summary>
+    Public ReadOnly Property selectedDachelement As Dachzeichnung.Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
+
+    Public ReadOnly Property Dachelement As RoofElemente
+        Get
+            Return Me.RoofElemente1
+        End Get
+    End Property
+
     Public ReadOnly Property Zeichnung As RoofElemente
         Get
             Return Me.RoofElemente1

@@ -6,6 +6,13 @@ Namespace Data
     ''' </summary>
     Partial Class Dachzeichnung
 
+        ''' <summary>Das Gestellsystem (die Berechnung), das auf dem Dach liegt (Gestellsystem).</summary>
+        Public ReadOnly Property Gestell As Galnelio.Interface.Gestellsystem.IGestellsystem
+            Get
+                Return Me.Gestellsystem
+            End Get
+        End Property
+
         ''' <summary>Die Dachneigung in Grad (DachNeigung_grad).</summary>
         Public ReadOnly Property Dachneigung As Integer
             Get
