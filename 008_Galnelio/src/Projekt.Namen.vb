@@ -57,6 +57,16 @@ Partial Public Class Projekt
         Return ProjektdateiNameMitPfad
     End Function
 
+    Public ReadOnly Property Name() As String
+        Get
+            Return ProjektdateiNameMitPfad
+        End Get
+    End Property
+
+    Public Sub setName(ByVal p_Name As String)
+        ProjektdateiNameMitPfad = p_Name
+    End Sub
+
 #End Region
 
 #Region "Auslegung"
@@ -445,6 +455,76 @@ Partial Public Class Projekt
     Public Sub setWirtschaftlichkeit(ByVal p_Wirtschaftlichkeit As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
         Wirtschaftlichkeit = p_Wirtschaftlichkeit
     End Sub
+
+    ''' <summary>Die Wirtschaftlichkeitsdaten, wie der Wirtschaftlichkeitsdialog sie speichert.</summary>
+    Public Sub setIstWirtProjekt(ByVal p_WirtProjekt As Object)
+        Wirtschaftlichkeit = CType(p_WirtProjekt, Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
+    End Sub
+
+#End Region
+
+#Region "AC-Anschlussplan"
+
+    ''' <summary>
+    ''' Die Wechselrichter und Unterverteilungen des AC-Anschlussplans über ihre ID, ihre Zahl, die
+    ''' Hauptleitung (Hauptverteilung) und die Zählerleitung (Messung), unter den Namen, unter denen
+    ''' ModPVscout den Plan des Projekts bearbeitet.
+    ''' </summary>
+    Public Function getWechselrichterItemByID(ByVal p_ID As Integer) As Galnelio.ACAnschlussPlan.ItemWechselrichter
+        Return m_ACAnschlussplan.getACAnschlussPlanItemWechselrichterByID(p_ID)
+    End Function
+
+    Public Function getUnterverteilungByID(ByVal p_ID As Integer) As Galnelio.ACAnschlussPlan.ItemUnterverteilung
+        Return m_ACAnschlussplan.getACAnschlussPlanItemUnterverteilungByID(p_ID)
+    End Function
+
+    Public Sub addUnterverteilung(ByVal p_Unterverteilung As Galnelio.ACAnschlussPlan.ItemUnterverteilung)
+        m_ACAnschlussplan.addACAnschlussPlanUnterverteilungItem(p_Unterverteilung)
+    End Sub
+
+    ''' <summary>Entfernt die Unterverteilung an der Stelle p_ID der Liste (die IDs sind die Stellen).</summary>
+    Public Sub removeUnterverteilungByID(ByVal p_ID As Integer)
+        m_ACAnschlussplan.removeLastACAnschlussPlanUnterverteilungItem(p_ID)
+    End Sub
+
+    Public Function getAnzahlUV() As Integer
+        Return m_ACAnschlussplan.maxAnzahlUnterverteilungen
+    End Function
+
+    Public Sub setAnzahlUV(ByVal p_AnzahlUV As Integer)
+        m_ACAnschlussplan.maxAnzahlUnterverteilungen = p_AnzahlUV
+    End Sub
+
+    Public Function getHauptverteilung() As Galnelio.ACAnschlussPlan.ItemHauptleitung
+        Return m_ACAnschlussplan.Hauptleitung
+    End Function
+
+    Public Function getMessung() As Galnelio.ACAnschlussPlan.ItemZaehlerleitung
+        Return m_ACAnschlussplan.Zaehlerleitung
+    End Function
+
+#End Region
+
+#Region "Auslegungsgrenzen"
+
+    ''' <summary>
+    ''' Die Auslegungsgrenzen des Projekts, die der Dialog der Auslegungsgrenzen (Wechselrichterfilter)
+    ''' zeigt und nach OK zurückschreibt (gehalten).
+    ''' </summary>
+    Public Property Auslegungsfaktor_UEberschreitung_beruecksichtigen As Boolean
+    Public Property Auslegungsfaktor_NennLeistungWr_pro_kWp As Decimal
+    Public Property Auslegungsfaktor_kVA_pro_kWp As Decimal
+    Public Property WR_Effizienz_erfordert_mehr_WR_Leistung_als_PV_Anlage As Boolean
+    Public Property Pv_Anlage_groesser_Trager_Leistung_verboten As Boolean
+    Public Property Ueberlastfaktor_kurzzeitig_WR_Nennleistung_zu_Erreichung_PV_Anl_Nennleist As Decimal
+    Public Property Faktor_Zusammenfasssung_AC_Kabel As Decimal
+    Public Property Einspeiseregelung_UeberlastBeruecksichtigen As Boolean
+    Public Property Einspeiseregelung_MaxReductionTime As Decimal
+    Public Property WR_Bevorzugen_Faktor_Ausnutzung_Trafoleistung As Decimal
+    Public Property WR_Bevorzugen_SuchFaktorSchrittweite_Einstellbedarf_WR_fuer_Trafoausnutzung As Decimal
+    Public Property WR_Bevorzugen_Faktor_Ueberschreitung_Trafoa_zu_PV As Decimal
+    Public Property Auslegungsokorrigierer2_auslegungsdiff_faktor As Decimal
+    Public Property Auslegungsokorrigierer2_aufrunden_faktor As Decimal
 
 #End Region
 
