@@ -181,7 +181,7 @@ Partial Public Module ModPVscout
 
                 ' A missing or empty list stops here, before the target file is opened, so no file
                 ' is created or truncated.
-                If Not stueckliste Is Nothing AndAlso stueckliste.AnzahlElemente > 0 Then
+                If Not stueckliste Is Nothing AndAlso stueckliste.Count > 0 Then
                     stueckliste.mainSchneeBerechnung(Date.Now, c_AnzahlDatenbanken)
                 Else
                     ModMsgBox.MsgBox(String.Format(Tools.StringTools.UeberSetzeFilterstring("Es ist keine Stückliste für den Export vorhanden!"), dlgFilespeichern.FileName), MsgBoxStyle.Information, My.Application.Info.ProductName)
@@ -204,12 +204,12 @@ Partial Public Module ModPVscout
                 Dim laufnummer As Integer = 0
                 ' Only items with a positive quantity get a position, counted from 1 without gaps.
                 ' The others get -1. Example: quantities 3, 0, 5 give positions 1, -1, 2.
-                For i As Integer = 1 To stueckliste.AnzahlElemente
-                    If stueckliste.Items(i - 1).MenueMenge > 0 Then
+                For i As Integer = 1 To stueckliste.Count
+                    If stueckliste.Items(i - 1).Anzahl > 0 Then
                         laufnummer += 1
-                        stueckliste.Items(i - 1).Pos = laufnummer
+                        stueckliste.Items(i - 1).Position = laufnummer
                     Else
-                        stueckliste.Items(i - 1).Pos = -1
+                        stueckliste.Items(i - 1).Position = -1
                     End If
                 Next
 
@@ -239,7 +239,7 @@ Partial Public Module ModPVscout
 
                 For Each element As BillOfMaterialsItem In stueckliste.Items
                     ' Skips the same items that got position -1 above, plus Nothing entries.
-                    If element Is Nothing OrElse element.MenueMenge <= 0 Then
+                    If element Is Nothing OrElse element.Anzahl <= 0 Then
 
                     Else
                         erzeugeZeileStueckliste(laufzeile, g_SettingsApplication.ZeichenkombinationAnfang, decimalseperator, element)

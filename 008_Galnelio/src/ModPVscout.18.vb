@@ -27,10 +27,10 @@ Partial Module ModPVscout
             ' r_Anlagengroesse is updated roof by roof, so an exception keeps the partial sum
             ' reached so far.
             For Each zeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung In getDaecher()
-                If zeichnung.GetPVModulglobal() IsNot Nothing Then
+                If zeichnung.PVModul IsNot Nothing Then
                     ' Each roof adds its module count times getModulleistung divided by 1000; 20
                     ' modules at 400 add 8. Roofs without a global module add nothing.
-                    r_Anlagengroesse += CStr(CDec(zeichnung.getAnzahlModule()) * getModulleistung(CType(zeichnung.GetPVModulglobal(), Galnelio.Artikel.PVModul)) / CDec(1000))
+                    r_Anlagengroesse += CStr(CDec(zeichnung.getAnzahlModule()) * getModulleistung(CType(zeichnung.PVModul, Galnelio.Artikel.PVModul)) / CDec(1000))
                 Else
                     r_Anlagengroesse += 0
                 End If
@@ -47,7 +47,7 @@ Partial Module ModPVscout
             ' Only items with a count above zero are kept for the final list.
             For i As Integer = 1 To r_Materialliste.Count
                 If r_Materialliste.Items(i - 1).anzahl > 0 Then
-                    mat.Add(r_Materialliste.Items(i - 1))
+                    mat.addItem(r_Materialliste.Items(i - 1))
                 End If
             Next
 
@@ -56,14 +56,14 @@ Partial Module ModPVscout
             End If
 
             If mat.Items IsNot Nothing Then
-                r_Materialliste.setItems(mat.Items.ToArray())
+                r_Materialliste.Items = mat.Items
             End If
 
             ' The final item order is set first, so positions are numbered from 1 in that order.
             r_Materialliste.setzeCollection(getDatenbankNr(), c_AnzahlDatenbanken)
 
             For i As Integer = 1 To r_Materialliste.Count
-                r_Materialliste.Items(i - 1).setPosition(i)
+                r_Materialliste.Items(i - 1).Position = i
             Next
         Catch ex As Exception
         End Try
@@ -102,6 +102,33 @@ Partial Module ModPVscout
         End If
 
         Return preis
+    End Function
+
+    ''' <summary>
+    ''' Der Angebotspreis der Stückliste des Projekts (für ein Dach und Feld, -1: alle): die Summe
+    ''' der Positionen, jede Preis mal Anzahl mal Verpackungseinheit, wie der Warenkorb sie zeigt.
+    ''' </summary>
+    Public Function calcAngebotspreisSumme(ByVal p_Projekt As Projekt, ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As Decimal
+        Dim summe As Decimal = 0
+        Dim stueckliste As BillOfMaterials = getMaterialliste(p_Projekt, p_DachID, p_FeldID, p_NeuBerechnen)
+        If stueckliste Is Nothing OrElse stueckliste.Items Is Nothing Then Return 0
+        For Each position As BillOfMaterialsItem In stueckliste.Items
+            If position Is Nothing OrElse position.Artikel Is Nothing Then Continue For
+            summe += position.Artikel.Preis * position.Anzahl * position.VerpackungsEinheit
+        Next
+        Return summe
+    End Function
+
+    ''' <summary>Die Stückliste des Projekts für ein Dach und Feld (-1: alle), auf Wunsch neu berechnet.</summary>
+    Public Function getMaterialliste(ByVal p_Projekt As Projekt, ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As BillOfMaterials
+        If p_Projekt Is Nothing Then Return Nothing
+        Return p_Projekt.GetBillOfMaterials(p_DachID, p_FeldID, p_NeuBerechnen)
+    End Function
+
+    ''' <summary>Die Nennleistung eines Moduls in Watt; ohne Modul 0.</summary>
+    Public Function getModulleistung(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Decimal
+        If p_PVModul Is Nothing Then Return 0
+        Return p_PVModul.Nennleistung
     End Function
 
     Public Function calcSpezifischerPreis(ByVal gesamtPreis As Decimal) As Decimal
@@ -190,8 +217,8 @@ Partial Module ModPVscout
                     ' called inside the loop, the last call receives the sum over all roofs.
                     nr += zeichnung.getAnteilAnDachzeichnung()
 
-                    If (zeichnung.GetPVModulglobal() IsNot Nothing) AndAlso (Not String.IsNullOrEmpty(zeichnung.GetPVModulglobal().getName())) Then
-                        Dim bim As Galnelio.Interface.Zeichnung.IPVModul = CType(zeichnung.GetPVModulglobal(), Galnelio.Interface.Zeichnung.IPVModul)
+                    If (zeichnung.PVModul IsNot Nothing) AndAlso (Not String.IsNullOrEmpty(zeichnung.PVModul.getName())) Then
+                        Dim bim As Galnelio.Interface.Zeichnung.IPVModul = CType(zeichnung.PVModul, Galnelio.Interface.Zeichnung.IPVModul)
                         ' Modules whose name contains "BIM" are copied into the user data list so
                         ' they stay available outside this project.
                         If bim.getName().Contains("BIM") Then
@@ -211,7 +238,7 @@ Partial Module ModPVscout
                                 End If
                             Next
                             If found = False Then
-                                modullListe.Add(CType(zeichnung.GetPVModulglobal, Galnelio.Artikel.PVModul))
+                                modullListe.Add(CType(zeichnung.PVModul, Galnelio.Artikel.PVModul))
                             End If
                             Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), modullListe, enumSerialisationType.unverschlüsselt, False)
 

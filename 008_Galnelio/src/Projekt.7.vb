@@ -58,10 +58,10 @@ Partial Public Class Projekt
                 ' Each AC and meter article goes in with quantity 1. If an article is not found,
                 ' it is skipped without an error.
                 If acArtikel IsNot Nothing Then
-                    acPlanBOM.Add(New BillOfMaterialsItem(-1, 1, 1, acArtikel, -1))
+                    acPlanBOM.addItem(New BillOfMaterialsItem(-1, 1, 1, acArtikel, -1))
                 End If
                 If zaehlerArtikel IsNot Nothing Then
-                    acPlanBOM.Add(New BillOfMaterialsItem(-1, 1, 1, zaehlerArtikel, -1))
+                    acPlanBOM.addItem(New BillOfMaterialsItem(-1, 1, 1, zaehlerArtikel, -1))
                 End If
                 m_stueckListenListe.addStueckliste(acPlanBOM)
             End If
