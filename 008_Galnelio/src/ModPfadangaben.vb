@@ -403,4 +403,18 @@ Public Module ModPfadangaben
     End Function
 #End Region
 
+#Region "Public Function TemplatePath As String"
+    ''' <summary>Der Ordner der Standorte (Wetterdaten je Standort), aus dem der Vorgabe-Standort genommen wird.</summary>
+    Public Function TemplatePath() As String
+        Return getPfadStandorte()
+    End Function
+#End Region
+
+#Region "Public Function getPfadLokalerBenutzerordner As String"
+    ''' <summary>Der lokale Ordner der Anwenderdaten (ohne Trennzeichen am Ende).</summary>
+    Public Function getPfadLokalerBenutzerordner() As String
+        Return getPfadAnwenderDaten()
+    End Function
+#End Region
+
 End Module
