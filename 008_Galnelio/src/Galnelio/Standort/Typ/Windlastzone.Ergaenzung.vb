@@ -7,6 +7,19 @@ Namespace Galnelio.Standort.Typ
             m_Value = p_Value
         End Sub
 
+        ''' <summary>Die Nummer der Windlastzone (getValue), unter den Namen der Windlastberechnungen.</summary>
+        Public ReadOnly Property Zone() As Integer
+            Get
+                Return m_Value
+            End Get
+        End Property
+
+        Public ReadOnly Property Windzone() As Integer
+            Get
+                Return m_Value
+            End Get
+        End Property
+
     End Class
 
 End Namespace
