@@ -72,7 +72,7 @@ Partial Public Module ModPVscout
         saveFileDialog1.Filter = ApplicationFileInfo.FileFilter
 
         ' Cancelling leaves the project and its file name untouched.
-        If saveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+        If saveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
             'wurde auf abbrechen gedrückt 
             g_dlgMain.Activate()
             Return False
