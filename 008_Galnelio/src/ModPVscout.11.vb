@@ -263,7 +263,7 @@ Partial Public Module ModPVscout
             ' If copying into the existing object fails, the main customer is replaced by a fresh
             ' copy. Errors are only logged.
             If Not g_projekt.HauptKunde.copyFrom(kundeDaten) Then
-                g_projekt.HauptKunde = glpKontakt.Kopiere(kundeDaten)
+                g_projekt.HauptKunde = CType(kundeDaten.Copy(), Galnelio.Kontakt.Kundendaten)
             End If
 
         Catch ex As Exception
@@ -276,9 +276,9 @@ Partial Public Module ModPVscout
         ' Without a main customer, the screen gets an empty record, and that record is not stored
         ' in the project.
         If g_projekt.HauptKunde Is Nothing Then
-            DirectCast(func, UserKundendaten.schreibwerteAufGui).Invoke(New Galnelio.Kontakt.Kundendaten)
+            DirectCast(func, UserKundendaten.schreibeWerte).Invoke(New Galnelio.Kontakt.Kundendaten)
         Else
-            DirectCast(func, UserKundendaten.schreibwerteAufGui).Invoke(g_projekt.HauptKunde)
+            DirectCast(func, UserKundendaten.schreibeWerte).Invoke(g_projekt.HauptKunde)
         End If
 
     End Sub

@@ -15,7 +15,7 @@ Partial Public Module ModPVscout
             ' The stored data are replaced only when the <> operator finds them different from the
             ' GUI data.
             If (g_projekt.ProjektDaten <> projektDaten) Then
-                g_projekt.ProjektDaten = deepCopy(projektDaten)
+                g_projekt.ProjektDaten = projektDaten.Copy()
             End If
 
         Catch ex As Exception
@@ -25,7 +25,7 @@ Partial Public Module ModPVscout
 
     End Sub
 
-    Private Sub g_dlgMain_UserProjekt_SchreibeWerteAufGui(ByVal sender As Object, ByVal func As userProjekt.getProjektdaten)
+    Private Sub g_dlgMain_UserProjekt_SchreibeWerteAufGui(ByVal sender As Object, ByVal func As UserProjektdaten.schreibeWerte)
         ' The GUI always receives an object. When the project has none, it gets an empty
         ' Projektdaten.
         If g_projekt.ProjektDaten IsNot Nothing Then
