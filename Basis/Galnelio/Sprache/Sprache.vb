@@ -56,6 +56,25 @@ Namespace Galnelio.Sprache
             Return getText(p_TextNr.ToString())
         End Function
 
+        ''' <summary>Der Name der deutschen Kultur (die erste Sprache des Programms).</summary>
+        Public Const GER As String = "de-DE"
+
+        ''' <summary>
+        ''' Setzt die Texte aller mehrsprachigen Controls der Sammlung in der eingestellten Sprache;
+        ''' die übrigen Controls werden nach mehrsprachigen Kindern durchsucht (ein mehrsprachiges
+        ''' Control setzt seine Kinder selbst).
+        ''' </summary>
+        Public Shared Sub setLanguage(ByVal p_Controls As System.Windows.Forms.Control.ControlCollection)
+            If p_Controls Is Nothing Then Return
+            For Each l_Control As System.Windows.Forms.Control In p_Controls
+                If TypeOf l_Control Is IControlMultiLanguage Then
+                    DirectCast(l_Control, IControlMultiLanguage).setLanguage()
+                Else
+                    setLanguage(l_Control.Controls)
+                End If
+            Next
+        End Sub
+
     End Class
 
 End Namespace
