@@ -225,6 +225,26 @@ Partial Public Class Projekt
     End Property
 
     ''' <summary>Schnee- und Windlast von Hand eingegeben (LasteingabeManuell).</summary>
+    ''' <summary>Ob Schnee- und Windlast von Hand eingegeben sind (LasteingabeManuell), unter den Namen der Standortmaske und der Gestellsysteme.</summary>
+    Public ReadOnly Property LastenManuell() As Boolean
+        Get
+            Return LasteingabeManuell
+        End Get
+    End Property
+
+    Public Sub setManuelleLasteingabe(ByVal p_Manuell As Boolean)
+        LasteingabeManuell = p_Manuell
+    End Sub
+
+    ''' <summary>Der Standort des Projekts und der Lieferant seiner Wetterdaten.</summary>
+    Public Sub setAktuellenstandort(ByVal p_Standort As Galnelio.Standort.Standort)
+        Standort = p_Standort
+    End Sub
+
+    Public Sub setLieferant(ByVal p_Lieferant As Galnelio.Standort.Typ.Lieferant)
+        If Standort IsNot Nothing Then Standort.Lieferant = p_Lieferant
+    End Sub
+
     Public Property Useschneewindeingeben() As Boolean
         Get
             Return LasteingabeManuell
