@@ -56,11 +56,11 @@ Partial Public Class UserProjektdaten
         Return True
     End Function
 
-    Public Sub ResetMe()
+    Public Sub ResetMe() Implements Controls.IReloadable.ResetMe
     End Sub
 
     Public Function getDescription() As Controls.StatusMonitor.Message Implements Navigation.IControlUserMainFrame.getDescription
-        Return Controls.StatusMonitor.Message.DESCPROJEKTDATEN
+        Return Galnelio.Controls.StatusMonitor.Message.DESCPROJEKTDATEN
     End Function
 #End Region
 
@@ -72,7 +72,7 @@ Partial Public Class UserProjektdaten
     End Sub
 #End Region
 
-    Public Sub SaveMe()
+    Public Sub SaveMe() Implements Controls.IReloadable.SaveMe
         ' Saving is left to the handler of ProjektDatenSchreiben, which receives m_VM. If no
         ' handler is attached, nothing is written.
         RaiseEvent ProjektDatenSchreiben(Me, m_VM)

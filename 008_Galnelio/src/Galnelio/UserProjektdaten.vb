@@ -66,10 +66,10 @@ Partial Public Class UserProjektdaten
     ''' Saving, loading, copying and contact import are left to subscribers of these events; raising
     ''' one with no subscriber does nothing.
     ''' </summary>
-    Public Event ProjektDatenSchreiben As ProjektDatenSchreibenEventHandler
-    Public Event ProjektDatenHolen As ProjektDatenHolenEventHandler
-    Public Event ProjektDatenZuKundenDaten As ProjektDatenZuKundenDatenEventHandler
-    Public Event AnsprechpartnerHolen As AnsprechpartnerHolenEventHandler
+    Public Event ProjektDatenSchreiben As Global.UserProjektdaten.ProjektDatenSchreibenEventHandler
+    Public Event ProjektDatenHolen As Global.UserProjektdaten.ProjektDatenHolenEventHandler
+    Public Event ProjektDatenZuKundenDaten As Global.UserProjektdaten.ProjektDatenZuKundenDatenEventHandler
+    Public Event AnsprechpartnerHolen As Global.UserProjektdaten.AnsprechpartnerHolenEventHandler
 
     ''' <summary>
     ''' Stays Nothing until a contact person is assigned.
