@@ -51,6 +51,35 @@ Namespace Galnelio
             Return DefaultStandortID
         End Function
 
+        ''' <summary>
+        ''' Die Wetterdaten des Vorgabe-Standorts: die Datei des Standardstandorts (DefaultStandortDateiName),
+        ''' ob eine eingestellt ist und ob eine Datei (mit oder ohne Pfad und Endung) sie ist.
+        ''' </summary>
+        Public Function hasDefaultWetterdatenFilename() As Boolean
+            Return Not String.IsNullOrEmpty(DefaultStandortDateiName)
+        End Function
+
+        Public Function getDefaultWetterdatenFilename() As String
+            Return DefaultStandortDateiName
+        End Function
+
+        Public Function isDefaultWetterdatenFilename(ByVal p_Datei As String) As Boolean
+            If String.IsNullOrEmpty(p_Datei) OrElse String.IsNullOrEmpty(DefaultStandortDateiName) Then Return False
+            Return String.Equals(System.IO.Path.GetFileNameWithoutExtension(p_Datei), System.IO.Path.GetFileNameWithoutExtension(DefaultStandortDateiName), StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        ''' <summary>Das Standard-PV-Modul (DefaultPVM) unter dem Namen der Modulauswahl.</summary>
+        Public ReadOnly Property g_CatalogPVModule As Galnelio.Artikel.PVModul
+            Get
+                Return DefaultPVM
+            End Get
+        End Property
+
+        ''' <summary>Der Umsatzsteuersatz in Prozent (Mehrwertsteuer_prozent).</summary>
+        Public Function getUmsatzsteuersatz() As Decimal
+            Return Mehrwertsteuer_prozent
+        End Function
+
         Public Function getStandort(ByVal p_Standardwert As String) As String
             If String.IsNullOrEmpty(DefaultStandortDateiName) Then Return p_Standardwert
             Return DefaultStandortDateiName
