@@ -104,19 +104,10 @@ Partial Module ModPVscout
         Return preis
     End Function
 
-    ''' <summary>
-    ''' Der Angebotspreis der Stückliste des Projekts (für ein Dach und Feld, -1: alle): die Summe
-    ''' der Positionen, jede Preis mal Anzahl mal Verpackungseinheit, wie der Warenkorb sie zeigt.
-    ''' </summary>
+    ''' <summary>Der Angebotspreis der Stückliste des Projekts für ein Dach und Feld (-1: alle): ihr Gesamtpreis (Projekt.calcStuecklisteGesamtpreis).</summary>
     Public Function calcAngebotspreisSumme(ByVal p_Projekt As Projekt, ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByVal p_NeuBerechnen As Boolean) As Decimal
-        Dim summe As Decimal = 0
-        Dim stueckliste As BillOfMaterials = getMaterialliste(p_Projekt, p_DachID, p_FeldID, p_NeuBerechnen)
-        If stueckliste Is Nothing OrElse stueckliste.Items Is Nothing Then Return 0
-        For Each position As BillOfMaterialsItem In stueckliste.Items
-            If position Is Nothing OrElse position.Artikel Is Nothing Then Continue For
-            summe += position.Artikel.Preis * position.Anzahl * position.VerpackungsEinheit
-        Next
-        Return summe
+        If p_Projekt Is Nothing Then Return 0
+        Return p_Projekt.calcStuecklisteGesamtpreis(p_DachID, p_FeldID, p_NeuBerechnen)
     End Function
 
     ''' <summary>Die Stückliste des Projekts für ein Dach und Feld (-1: alle), auf Wunsch neu berechnet.</summary>

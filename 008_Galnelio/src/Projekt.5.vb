@@ -471,7 +471,7 @@ Partial Public Class Projekt
             For Each Dze As Dachzeichnung In Daecherliste
                 ' The sum is an Integer and VB checks the addition, so a total above
                 ' Integer.MaxValue throws an OverflowException. An empty list gives 0.
-                sum_nModule += Dze.AnzahlModule
+                sum_nModule += Dze.getAnzahlModule()
             Next
             Return sum_nModule
         End Get
@@ -489,7 +489,7 @@ Partial Public Class Projekt
                 ' Peak is divided by 1000 so the result is in kWp. For example, 20 modules at 400
                 ' gives 20 * 400 / 1000 = 8 kWp. The Integer module count is widened to Double by
                 ' the multiplication. A drawing whose PVModul is Nothing throws here.
-                sum_AnlagenLeistung += Dze.AnzahlModule * Dze.PVModul.Peak / 1000
+                sum_AnlagenLeistung += Dze.getAnzahlModule() * Dze.PVModul.Peak / 1000
             Next
             Return sum_AnlagenLeistung
         End Get
