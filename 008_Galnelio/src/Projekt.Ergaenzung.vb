@@ -5,6 +5,11 @@ Partial Public Class Projekt
     Private m_MindestError As String
     Private m_MindestAbstandWarnung As String
 
+    ' Die Verschattung älterer Projektdateien (Typ, Skalierung, Azimut), wie ReadXml sie liest (gehalten).
+    Private VerschattungTyp As String
+    Private VerschattungSkalierung As String
+    Private VerschattungAzimuth As String
+
     ''' <summary>
     ''' Die Stueckliste des Speichers, wie ReadXml sie aus dem Element "SpeicherStueckliste" liest.
     ''' </summary>
