@@ -95,6 +95,21 @@ Partial Public Class Projekt
     End Property
 
     ''' <summary>Die Kombinationen zur Auswahl (KombinationListe) und die mit Speicher (KombinationListeMitAkku).</summary>
+    ''' <summary>Die Kombinationen (KombinationListe) und die Auslegung (Kombination) unter den Namen der Strangverschaltung und der Nachverschaltung.</summary>
+    Public ReadOnly Property CollKombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+    End Property
+
+    Public Function getAuslegung() As Galnelio.Auslegung.Kombination.DataList
+        Return m_kombination
+    End Function
+
+    Public Function getKombinationDataList() As Galnelio.Auslegung.Kombination.DataList
+        Return m_kombination
+    End Function
+
     Public Property Kombinationen() As Galnelio.Auslegung.Kombination.DataList
         Get
             Return m_kombinationListe
