@@ -85,11 +85,11 @@ Partial Public Module ModPVscout
     Private Function getModulVerteilerSucheKey(ByVal p_AnzBenutzerEingaenge As Integer, ByVal p_Strangueberwachung As Boolean, ByVal p_PVModul As Object, ByVal p_AnZStraengeProEingang As Integer) As String
         Dim keyArray(6) As String
         keyArray(0) = CType(p_AnzBenutzerEingaenge, String)
-        keyArray(1) = Galnelio.My.Resources.Resourcen.SEP
+        keyArray(1) = Global.My.Resources.Resourcen.SEP
         keyArray(2) = p_Strangueberwachung.ToString
-        keyArray(3) = Galnelio.My.Resources.Resourcen.SEP
+        keyArray(3) = Global.My.Resources.Resourcen.SEP
         keyArray(4) = CType(p_PVModul, String)
-        keyArray(5) = Galnelio.My.Resources.Resourcen.SEP
+        keyArray(5) = Global.My.Resources.Resourcen.SEP
         keyArray(6) = CType(p_AnZStraengeProEingang, String)
         Return String.Concat(keyArray)
     End Function
@@ -177,7 +177,7 @@ Partial Public Module ModPVscout
         End If
 
         For Each item In database
-            If item.Artikelpreis = 0 Then
+            If item.Preis = 0 Then
                 If Not item.Rahmentyp = p_rahmenart Then Continue For
                 If Not item.Aktiv Then Continue For
                 Return DirectCast(item.Clone(), Galnelio.Artikel.PVModul)
@@ -196,7 +196,7 @@ Partial Public Module ModPVscout
         End If
 
         For Each item As Galnelio.Artikel.PVModul In database
-            If (item.Artikeltext = p_artikelText) Then
+            If (item.getBeschreibung1() = p_artikelText) Then
                 If Not item.Aktiv Then Continue For
                 Return DirectCast(item.Clone(), Galnelio.Artikel.PVModul)
             End If
@@ -242,7 +242,7 @@ Partial Public Module ModPVscout
         End If
 
         For Each item In database
-            If item.Hoehe = p_ModulSize_MM.Height Then
+            If item.Laenge = p_ModulSize_MM.Height Then
                 If item.Breite = p_ModulSize_MM.Width Then
                     If Not item.Aktiv Then Continue For
                     Dim ArtikelToReturn As Galnelio.Artikel.PVModul
