@@ -563,4 +563,89 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Kennwerte unter weiteren Namen"
+
+    ''' <summary>Die Zahl der Module aller Dächer (AnzahlModuleInDaecherliste).</summary>
+    Public ReadOnly Property AnzahlModule() As Integer
+        Get
+            Return AnzahlModuleInDaecherliste
+        End Get
+    End Property
+
+    ''' <summary>Die Anlagenleistung in kWp (Anlagenleistung_kWp), unter den Namen der Filter, Ausdrucke und Prüfungen.</summary>
+    Public ReadOnly Property Anlagengroesse_kWp() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property Anlagengroesse() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property Gesamtleistung() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property PV_Anlage_Leistung_kWp() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    ''' <summary>Der AC-Anschlussplan (ACAnschlussplan).</summary>
+    Public ReadOnly Property AnschlussplanAC() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            Return m_ACAnschlussplan
+        End Get
+    End Property
+
+    ''' <summary>Die Modultemperaturen der Auslegung: die niedrigste (für die Leerlaufspannung) und die höchste.</summary>
+    Public ReadOnly Property TemperaturMin() As Decimal
+        Get
+            Return MinTemperaturModulUoc_grad
+        End Get
+    End Property
+
+    Public ReadOnly Property TemperaturMax() As Decimal
+        Get
+            Return MaxTemperaturModul_grad
+        End Get
+    End Property
+
+    ''' <summary>Ob Schnee- und Windlast vorgegeben (von Hand eingegeben) sind, und die vorgegebenen Lasten in kN/m².</summary>
+    Public ReadOnly Property LastenVorgegeben() As Boolean
+        Get
+            Return LasteingabeManuell
+        End Get
+    End Property
+
+    Public ReadOnly Property Schneelast_kN_m2() As Decimal
+        Get
+            Return Schneelast
+        End Get
+    End Property
+
+    Public ReadOnly Property Windlast_kN_m2() As Decimal
+        Get
+            Return Windlast
+        End Get
+    End Property
+
+    ''' <summary>Der Hauptkunde des Projekts (HauptKunde), wie Equals ihn vergleicht.</summary>
+    Public ReadOnly Property Kunde() As Galnelio.Kontakt.Kundendaten
+        Get
+            Return HauptKunde
+        End Get
+    End Property
+
+    ''' <summary>Die Bezeichnung des Zielstandorts, wie die Standortwahl sie setzt (gehalten).</summary>
+    Public Property StandortBezeichnung As String
+
+#End Region
+
 End Class
