@@ -18,7 +18,7 @@ Partial Public Class FrmAngebotdaten
 
     Private Sub speicherDatensatz(selectedArtikelIndex As Integer)
         ' Zuerst prüfen wir ob es den Artikel in unserer Liste schon gibt
-        Dim editingIndex = getIndexOfArtikelInList(selectedArtikelIndex)
+        Dim editingIndex = setSelectedArtikel(selectedArtikelIndex)
 
         ' This runs before validation, so the article number box stays disabled even when the
         ' entry is rejected.
@@ -39,7 +39,7 @@ Partial Public Class FrmAngebotdaten
         End If
 
         m_unsavedData = True
-        editingIndex = uebernehmeArtikelInListe(selectedArtikelIndex)
+        editingIndex = setSelectedArtikelLv(selectedArtikelIndex)
 
         ' Uses the position returned by the take-over, not the one from the lookup.
         lvListeOverview.SelectedIndices.Add(editingIndex)
@@ -60,10 +60,10 @@ Partial Public Class FrmAngebotdaten
                 ' A zero price is never written, so the stored price stays as it was. Availability
                 ' is written for every article.
                 If artikel.getPreis() <> System.Decimal.Zero Then
-                    schreibePreisIntoDatabase(artikel.getArtikelnummer(), artikel.getPreis())
+                    addOrSetToDbPreise(artikel.getArtikelnummer(), artikel.getPreis())
                 End If
 
-                schreibeVerfuegbarkeitIntoDatabase(artikel.getArtikelnummer(), artikel.getVerfuegbar(), 0)
+                addOrSetToNichtVerfuegbar(artikel.getArtikelnummer(), artikel.getVerfuegbar(), 0)
             Next artikel
 
             RaiseEvent SchreibeDbPreiseDatenbank(Me, m_PreiseListe)
@@ -130,7 +130,7 @@ Partial Public Class FrmAngebotdaten
             m_EditingArtikel = Nothing
         End If
 
-        zeigeArtikel(m_EditingArtikel)
+        writeValues(m_EditingArtikel)
     End Sub
 
     Private Sub FrmAngebotdaten_FormClosing(sender As Object, e As FormClosingEventArgs)

@@ -7,6 +7,15 @@ Namespace Galnelio
             m_MinLL = p_MinLL
         End Sub
 
+        ''' <summary>Nummer und Verfügbarkeit unter den Namen der Angebotsdaten.</summary>
+        Public Function getArtikelnummer() As String
+            Return m_Artikelnummer
+        End Function
+
+        Public Sub setVerfuegbarkeit(ByVal p_Verfuegbar As Boolean)
+            m_Verfuegbar = p_Verfuegbar
+        End Sub
+
         ''' <summary>
         ''' Elementnamen, unter denen ReadXml und WriteXml die Felder führen.
         ''' </summary>
