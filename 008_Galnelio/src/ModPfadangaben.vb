@@ -417,4 +417,11 @@ Public Module ModPfadangaben
     End Function
 #End Region
 
+#Region "Public Function istNetzwerkbetriebAktiv As Boolean"
+    ''' <summary>Ob das Programm im Netzwerk arbeitet: mit der zentralen Datenbank (UsePathToCentralDB), deren Pfad getSourcePathForDatabase liefert.</summary>
+    Public Function istNetzwerkbetriebAktiv() As Boolean
+        Return g_SettingsApplication.UsePathToCentralDB
+    End Function
+#End Region
+
 End Module
