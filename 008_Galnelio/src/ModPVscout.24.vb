@@ -299,7 +299,7 @@ Partial Public Module ModPVscout
         RemoveHandler dlgUpdate.StarteDasSetupUndBeendeDasProgramm, AddressOf FrmInternetUpdate_StarteDasSetupUndBeendeDasProgramm
 
         ' Databases are reloaded after every run of the dialog, even when no update took place.
-        ladeDatenbankenNeu()
+        reloadDatenbanken()
 
         dlgUpdate.Dispose()
 
