@@ -234,7 +234,7 @@ Partial Module ModPVscout
                 p_itemWechselrichter.Wechselrichter = CType(m_einzelnerWR.Wechselrichter.Clone(), PVscout.Artikel.Wechselrichter)
 
                 'minimaler Querschnitt als Start
-                p_itemWechselrichter.Kabelquerschnitt_qmm = getMinimalerQuerschnittWR_qmm(p_itemWechselrichter)
+                p_itemWechselrichter.Kabelquerschnitt_qmm = GetMinimalerQuerschnittAbWR(p_itemWechselrichter)
 
                 'Spannungsfall als Start
                 SetspannungsabfallWR(p_itemWechselrichter)

@@ -198,13 +198,13 @@ Partial Module ModPVscout
     Public Sub g_dlgMain_Kabelquerschnitt_AbHV_Changed(ByVal sender As Object, ByVal p_Kabelquerschnitt_qmm As Decimal)
         If g_projekt Is Nothing Then Return
         g_projekt.getHauptverteilung.setMinimalerQueschnittAC_AbUV_qmm(p_Kabelquerschnitt_qmm)
-        SpannungsabfallFeststellen()
+        SetSpannungsabfallAbHV()
     End Sub
 
     Public Sub g_dlgMain_Kabellaenge_AbHV_Changed(ByVal sender As Object, ByVal p_Kabellaenge_m As Decimal)
         If g_projekt Is Nothing Then Return
         g_projekt.getHauptverteilung.setKabellaenge_m(p_Kabellaenge_m)
-        SpannungsabfallFeststellen()
+        SetSpannungsabfallAbHV()
     End Sub
 
     Public Sub g_dlgMain_VerlegeartHV_Changed(ByVal sender As Object, ByVal p_KabelVerlegeart As KabelVerlegeart)
@@ -217,19 +217,19 @@ Partial Module ModPVscout
     Public Sub g_dlgMain_KabelmaterialHV_Changed(ByVal sender As Object, ByVal p_Kabelmaterial As Kabelmaterial)
         If g_projekt Is Nothing Then Return
         g_projekt.getHauptverteilung.setKabelmaterial(p_Kabelmaterial)
-        SpannungsabfallFeststellen()
+        SetSpannungsabfallAbHV()
     End Sub
 
     Public Sub g_dlgMain_Kabelquerschnitt_AbZaehler_Changed(ByVal sender As Object, ByVal p_Kabelquerschnitt_qmm As Decimal)
         If g_projekt Is Nothing Then Return
         g_projekt.getMessung.setMinimalerQueschnittAC_AbUV_qmm(p_Kabelquerschnitt_qmm)
-        SpannungsabfallZaehlerFeststellen()
+        SetSpannungsabfallAbZaehler()
     End Sub
 
     Public Sub g_dlgMain_Kabellaenge_AbZaehler_Changed(ByVal sender As Object, ByVal p_Kabellaenge_m As Decimal)
         If g_projekt Is Nothing Then Return
         g_projekt.getMessung.setKabellaenge_m(p_Kabellaenge_m)
-        SpannungsabfallZaehlerFeststellen()
+        SetSpannungsabfallAbZaehler()
     End Sub
 
     Public Sub g_dlgMain_VerlegeartZaehler_Changed(ByVal sender As Object, ByVal p_KabelVerlegeart As KabelVerlegeart)

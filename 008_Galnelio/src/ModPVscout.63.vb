@@ -32,7 +32,7 @@ Partial Public Module ModPVscout
     Public Sub g_dlgMain_KabelmaterialZaehler_Changed(ByVal sender As Object, ByVal p_Kabelmaterial As Galnelio.Typ.Kabelmaterial)
         If g_projekt Is Nothing Then Exit Sub
         ZaehlerzuleitungKabel(ZaehlerzuleitungSicherung(g_projekt)) = p_Kabelmaterial
-        OnProjektChanged()
+        setProjektGeaendert()
     End Sub
 
     Public Sub g_dlgMain_SicherungArt_WR_Changed(ByVal sender As Object, p_WechselrichterID As Integer, ByVal p_SicherungArt As Galnelio.Typ.Sicherungstyp, ByVal p_ListViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem)

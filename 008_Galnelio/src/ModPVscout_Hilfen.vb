@@ -422,4 +422,45 @@ Partial Public Module ModPVscout
         Return m_auslegungsBackgroundWorker
     End Function
 
+    ''' <summary>Marks the project as changed since it was created, loaded or saved.</summary>
+    Private Sub setProjektGeaendert()
+        g_projekt.Geaendert = True
+    End Sub
+
+    ''' <summary>
+    ''' Performance ratio of a combination (Kombination.Data) from the site's irradiance frequencies and
+    ''' temperatures, with the curtailment factor, as the specific yield of a combination is computed.
+    ''' </summary>
+    Private Function getPerformanceRatio(ByVal p_Kombination As Object) As Double
+        Return Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor())
+    End Function
+
+    ''' <summary>Sorts combinations by performance ratio, the higher first.</summary>
+    Private Function CompareKombiNachPR(ByVal x As Object, ByVal y As Object) As Integer
+        Return getPerformanceRatio(y).CompareTo(getPerformanceRatio(x))
+    End Function
+
+    ''' <summary>Sorts combinations by number of inverters, the fewer first; equal numbers by performance ratio.</summary>
+    Private Function CompareKombiNachAnzWRUndPR(ByVal x As Object, ByVal y As Object) As Integer
+        Dim anzahl As Integer = DirectCast(x, Galnelio.Auslegung.Kombination.Data).getAnzahlWechselrichter().CompareTo(DirectCast(y, Galnelio.Auslegung.Kombination.Data).getAnzahlWechselrichter())
+        If anzahl <> 0 Then Return anzahl
+        Return CompareKombiNachPR(x, y)
+    End Function
+
+    ''' <summary>
+    ''' Latitude and longitude of the raw data record with that ID in the project site database;
+    ''' Single.MinValue when there is none (getAngenaeherteRohdatenAusDB then takes the project's site).
+    ''' </summary>
+    Private Function getDBLatitude(ByVal p_KompletteID As String) As Single
+        Dim rohdaten As ALVAVEL.Ertrag.Rohdaten = getRohdatenAusDB(p_KompletteID)
+        If rohdaten Is Nothing Then Return Single.MinValue
+        Return CSng(rohdaten.Latitude)
+    End Function
+
+    Private Function getDBLongitude(ByVal p_KompletteID As String) As Single
+        Dim rohdaten As ALVAVEL.Ertrag.Rohdaten = getRohdatenAusDB(p_KompletteID)
+        If rohdaten Is Nothing Then Return Single.MinValue
+        Return CSng(rohdaten.Longitude)
+    End Function
+
 End Module
