@@ -463,4 +463,16 @@ Partial Public Module ModPVscout
         Return CSng(rohdaten.Longitude)
     End Function
 
+    ''' <summary>
+    ''' Gibt alle Freischalter der Freischalterdatenbank als IFreischalter zurück (wie getElektrikIModulverteiler).
+    ''' </summary>
+    Public Function getElektrikIFreischalter() As List(Of Galnelio.Interface.Elektrik.IFreischalter)
+        Return getFreischalterDatabase.ConvertAll(Of Galnelio.Interface.Elektrik.IFreischalter)(New Converter(Of PVscout.Artikel.Freischalter, Galnelio.Interface.Elektrik.IFreischalter)(AddressOf ConvertFreischalter))
+    End Function
+
+    ''' <summary>Whether an inverter has no MPP tracker (the manual rewiring offers only inverters with trackers).</summary>
+    Public Function isOhneMppt(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return p_Wechselrichter.AnzahlMppTracker = 0
+    End Function
+
 End Module
