@@ -14,7 +14,7 @@ Partial Public Module ModPVscout
                        ByVal p_startId As Object, _
                        ByVal p_endId As Object)
 
-        GUI_Auslegung_UserVerkabelungitem_schreibeGueltigeKabel_click(CType(sender, GUI.Auslegung.UserVerkabelungitem), _
+        holeDieKabelAusDerDatenbankUndschreibeSieAufDieGui(CType(sender, GUI.Auslegung.UserVerkabelungitem), _
                                                                       func, _
                                                                       p_VerschaltungsIndex, p_startId, p_endId)
 

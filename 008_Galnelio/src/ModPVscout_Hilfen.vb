@@ -116,6 +116,16 @@ Partial Public Module ModPVscout
         Return getAktuellesDach()
     End Function
 
+    ''' <summary>
+    ''' The PV generator being edited: the selected roof drawing, which holds its roof type, module, module
+    ''' orientation, mounting system and roof covering.
+    ''' </summary>
+    Private ReadOnly Property g_Generator As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return getAktiveDachzeichnung()
+        End Get
+    End Property
+
     ''' <summary>A roof of the project by its number, Nothing if there is none.</summary>
     Private Function sucheDach(ByVal p_DachID As Integer) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return Nothing
@@ -473,6 +483,22 @@ Partial Public Module ModPVscout
     ''' <summary>Whether an inverter has no MPP tracker (the manual rewiring offers only inverters with trackers).</summary>
     Public Function isOhneMppt(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
         Return p_Wechselrichter.AnzahlMppTracker = 0
+    End Function
+
+    ''' <summary>
+    ''' The decimal values of a text file of the site data (one or more a line, separated by blanks, tabs or
+    ''' semicolons, written with a point); none when there is no file.
+    ''' </summary>
+    Private Function leseDezimalWerte(ByVal p_Datei As IO.StreamReader) As Decimal()
+        Dim werte As New List(Of Decimal)
+        If p_Datei Is Nothing Then Return werte.ToArray()
+        Do While Not p_Datei.EndOfStream
+            For Each feld As String In p_Datei.ReadLine().Split(New Char() {" "c, ControlChars.Tab, ";"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim wert As Decimal
+                If Decimal.TryParse(feld, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, wert) Then werte.Add(wert)
+            Next
+        Loop
+        Return werte.ToArray()
     End Function
 
 End Module
