@@ -244,7 +244,7 @@ Partial Public Module ModPVscout
 #Region "Encryption"
     Public Sub VerschluessleUndComprimmierEineProjektDatei(ByVal p_filename As String)
         Dim lz_projekt As New Projekt
-        startSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
+        Serialisation(Of Projekt).startSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
         Serialisation(Of Projekt).startDeSerialize(p_filename, lz_projekt, enumSerialisationType.BinaryFormatter, False)
     End Sub
 
@@ -256,7 +256,7 @@ Partial Public Module ModPVscout
         If Not IstProjektDatei(p_filename) Then Exit Sub
         Dim lz_projekt As New Projekt
         Serialisation(Of Projekt).startDeSerialize(p_filename, lz_projekt, enumSerialisationType.BinaryFormatter, False)
-        startSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
+        Serialisation(Of Projekt).startSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
     End Sub
 
     Public Sub EntschluessleUndDecomprimmieEineDatei(Of serializeType)(ByVal p_filenameSource As String, ByVal p_filenameDestination As String, ByVal p_encoding As Encoding)

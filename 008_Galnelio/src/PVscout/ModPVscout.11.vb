@@ -284,30 +284,30 @@ Partial Public Module ModPVscout
     If Not TypeOf g_Projekt.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then Return
 
     If g_SettingsApplication.Wartungsgang IsNot Nothing AndAlso
-       g_SettingsApplication.Wartungsgang.Aktiv AndAlso
-       g_SettingsApplication.Wartungsgang.MaxAbstand < 18000D Then
+       g_SettingsApplication.Wartungsgang.istXAktiv AndAlso
+       g_SettingsApplication.Wartungsgang.XAbstandBeginnNach_mm < 18000D Then
 
       r_wartungsgang = g_SettingsApplication.Wartungsgang
 
     Else
 
-      ' Reached when the settings walkway is missing, inactive or has MaxAbstand of 18000 or more;
-      ' a default with the 18000 limit replaces it. For example, a settings MaxAbstand of 20000 is
+      ' Reached when the settings walkway is missing, inactive or has XAbstandBeginnNach_mm of 18000 or more;
+      ' a default with the 18000 limit replaces it. For example, a settings XAbstandBeginnNach_mm of 20000 is
       ' not kept.
       r_wartungsgang = New Wartungsgang(True, False, 400D, 0D, 18000D, 0D)
 
     End If
 
     ' Runs after the general rule and overrides it, so the stricter 16000 limit wins. For example,
-    ' an active settings MaxAbstand of 17000 passes the 18000 check above but is replaced here
+    ' an active settings XAbstandBeginnNach_mm of 17000 passes the 18000 check above but is replaced here
     ' when Querverlegung is off.
     If TypeOf g_Projekt.Gestell Is PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez Then
 
       If Not CType(g_Projekt.Gestell, PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez).Querverlegung Then
 
         If g_SettingsApplication.Wartungsgang IsNot Nothing AndAlso
-           g_SettingsApplication.Wartungsgang.Aktiv AndAlso
-           g_SettingsApplication.Wartungsgang.MaxAbstand < 16000D Then
+           g_SettingsApplication.Wartungsgang.istXAktiv AndAlso
+           g_SettingsApplication.Wartungsgang.XAbstandBeginnNach_mm < 16000D Then
 
           r_wartungsgang = g_SettingsApplication.Wartungsgang
 
