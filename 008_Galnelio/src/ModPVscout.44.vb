@@ -58,7 +58,7 @@ Partial Public Module ModPVscout
             '//-----------------------------------
             Dim listeWR As List(Of PVscout.Artikel.Wechselrichter) = DirectCast(p_e, List(Of PVscout.Artikel.Wechselrichter))
 
-            Dim uebergabeParameterKombinationen As UebergabeParameter_getKombinationen = CType(UebergabeParameter_getKombinationen_Erzeugen(g_SettingsApplication.isExperteAuslegung), UebergabeParameter_getKombinationen)
+            Dim uebergabeParameterKombinationen As UebergabeParameter_getKombinationen = CType(UebergabeParamKombinationMehrereDaecher(g_SettingsApplication.isExperteAuslegung), UebergabeParameter_getKombinationen)
 
             '//----------------------------------------------------
 
@@ -134,7 +134,7 @@ Partial Public Module ModPVscout
                                         Dim einstrahlungsHaeufigkeiten_sqr_max As Dictionary(Of String, List(Of Integer)) = getEinstrahlungsHaeufigkeitenarray()
                                         Dim temperatrurarray As Dictionary(Of String, List(Of Double)) = getTemperatrurarray()
 
-                                        Dim listeDaecher As List(Of MehrereDaecher.UebergabeParameter.DachInfo) = CType(UebergabeParameter_getKombinationen_Erzeugen(False), UebergabeParameter_getKombinationen).m_ListeDachInfo
+                                        Dim listeDaecher As List(Of MehrereDaecher.UebergabeParameter.DachInfo) = CType(UebergabeParamKombinationMehrereDaecher(False), UebergabeParameter_getKombinationen).m_ListeDachInfo
 
                                         Dim istSatellitenberechnung As Boolean = g_projekt.Satellitenberechnung
                                         ' Percent values become fractions, for example 20 becomes
@@ -149,7 +149,7 @@ Partial Public Module ModPVscout
                                             istSatellitenberechnung = False
                                         End If
                                         Dim maxIOIterationenMultiplikator As Double = 15
-                                        Dim istMultiThreadHochskallieren As Boolean = CType(UebergabeParameter_getKombinationen_Erzeugen(False), UebergabeParameter_getKombinationen).m_MultiThreadHochskallieren
+                                        Dim istMultiThreadHochskallieren As Boolean = CType(UebergabeParamKombinationMehrereDaecher(False), UebergabeParameter_getKombinationen).m_MultiThreadHochskallieren
 
                                         If Not isNotMultiThreadHochskallieren_AndIsNotPVSpeicherBerechnungDebug() Then
                                             'wenn lasprofile berechnt werden dann dürfen sie NICHT mit hochskaliert werden.
