@@ -15,6 +15,8 @@ Namespace Galnelio.Artikel
         Public Property minQuerschnitt_qmm As Double
         ''' <summary>Größter Leiterquerschnitt, den der Steckverbinder aufnimmt, in mm².</summary>
         Public Property maxQuerschnitt_qmm As Double
+        ''' <summary>Steckerart (Stecker, Buchse, Abzweig-, Adapterstecker ...), nach der die Y-Stecker-Suche filtert.</summary>
+        Public Property Steckertyp As Galnelio.Typ.Stecker = Galnelio.Typ.Stecker.UNBEKANNT
 
         Public Sub New()
             MyBase.New()
@@ -26,6 +28,7 @@ Namespace Galnelio.Artikel
                 Anschlussart = p_Verbindung.Anschlussart
                 minQuerschnitt_qmm = p_Verbindung.minQuerschnitt_qmm
                 maxQuerschnitt_qmm = p_Verbindung.maxQuerschnitt_qmm
+                Steckertyp = p_Verbindung.Steckertyp
             End If
         End Sub
 
@@ -38,6 +41,9 @@ Namespace Galnelio.Artikel
                 Case "Anschlussart"
                     Anschlussart = New Galnelio.Typ.Anschluss
                     Anschlussart.ReadXml(p_reader)
+                Case "Steckertyp"
+                    Steckertyp = New Galnelio.Typ.Stecker
+                    Steckertyp.ReadXml(p_reader)
                 Case "minQuerschnitt_qmm" : minQuerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "maxQuerschnitt_qmm" : maxQuerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case Else
@@ -51,6 +57,11 @@ Namespace Galnelio.Artikel
             If Anschlussart IsNot Nothing Then
                 p_writer.WriteStartElement("Anschlussart")
                 Anschlussart.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            End If
+            If Steckertyp IsNot Nothing Then
+                p_writer.WriteStartElement("Steckertyp")
+                Steckertyp.WriteXml(p_writer)
                 p_writer.WriteEndElement()
             End If
             p_writer.WriteElementString("minQuerschnitt_qmm", XmlConvert.ToString(minQuerschnitt_qmm))
