@@ -26,6 +26,8 @@ Namespace Galnelio.Artikel
                 m_StranganzahlMax_Eingang = p_Freischalter.m_StranganzahlMax_Eingang
                 m_StranganzahlMax_Ausgang = p_Freischalter.m_StranganzahlMax_Ausgang
                 DCAnschluss = p_Freischalter.DCAnschluss
+                maxEingangsquerschnitt_qmm = p_Freischalter.maxEingangsquerschnitt_qmm
+                maxAusgangsquerschnitt_qmm = p_Freischalter.maxAusgangsquerschnitt_qmm
             End If
         End Sub
 
@@ -62,6 +64,10 @@ Namespace Galnelio.Artikel
         ''' <summary>Steckverbinder der DC-Anschlüsse.</summary>
         Public Property DCAnschluss As Galnelio.Typ.Anschluss = Galnelio.Typ.Anschluss.UNBEKANNT
 
+        ''' <summary>Größter Leiterquerschnitt der Eingangs- und der Ausgangsklemmen in mm² (für den Kabelweg bei Klemmanschluss).</summary>
+        Public Property maxEingangsquerschnitt_qmm As Double
+        Public Property maxAusgangsquerschnitt_qmm As Double
+
         Public Overrides Function Copy() As Object
             Return New Freischalter(Me)
         End Function
@@ -71,6 +77,8 @@ Namespace Galnelio.Artikel
                 Case "StranganzahlMax" : m_StranganzahlMax = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                Case "maxEingangsquerschnitt_qmm" : maxEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "maxAusgangsquerschnitt_qmm" : maxAusgangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "DCAnschluss"
                     DCAnschluss = New Galnelio.Typ.Anschluss
                     DCAnschluss.ReadXml(p_reader)
@@ -85,6 +93,8 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StranganzahlMax", XmlConvert.ToString(m_StranganzahlMax))
             p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
             p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
+            p_writer.WriteElementString("maxEingangsquerschnitt_qmm", XmlConvert.ToString(maxEingangsquerschnitt_qmm))
+            p_writer.WriteElementString("maxAusgangsquerschnitt_qmm", XmlConvert.ToString(maxAusgangsquerschnitt_qmm))
             If DCAnschluss IsNot Nothing Then
                 p_writer.WriteStartElement("DCAnschluss")
                 DCAnschluss.WriteXml(p_writer)

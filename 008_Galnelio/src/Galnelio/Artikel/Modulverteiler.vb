@@ -25,6 +25,8 @@ Namespace Galnelio.Artikel
                 m_StranganzahlMax_Ausgang = p_Modulverteiler.m_StranganzahlMax_Ausgang
                 m_StrangSicherung = p_Modulverteiler.m_StrangSicherung
                 DCAnschluss = p_Modulverteiler.DCAnschluss
+                maxQuerschnittEingang_qmm = p_Modulverteiler.maxQuerschnittEingang_qmm
+                maxQuerschnittAusgang_qmm = p_Modulverteiler.maxQuerschnittAusgang_qmm
             End If
         End Sub
 
@@ -100,6 +102,10 @@ Namespace Galnelio.Artikel
         ''' <summary>Steckverbinder der DC-Anschlüsse.</summary>
         Public Property DCAnschluss As Galnelio.Typ.Anschluss = Galnelio.Typ.Anschluss.UNBEKANNT
 
+        ''' <summary>Größter Leiterquerschnitt der Eingangs- und der Ausgangsklemmen in mm² (für den Kabelweg bei Klemmanschluss).</summary>
+        Public Property maxQuerschnittEingang_qmm As Double
+        Public Property maxQuerschnittAusgang_qmm As Double
+
         Public Overrides Function Copy() As Object
             Return New Modulverteiler(Me)
         End Function
@@ -110,6 +116,8 @@ Namespace Galnelio.Artikel
                 Case "StranganzahlMax_Eingang" : m_StranganzahlMax_Eingang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "StrangSicherung" : m_StrangSicherung = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "maxQuerschnittEingang_qmm" : maxQuerschnittEingang_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "maxQuerschnittAusgang_qmm" : maxQuerschnittAusgang_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "DCAnschluss"
                     DCAnschluss = New Galnelio.Typ.Anschluss
                     DCAnschluss.ReadXml(p_reader)
@@ -125,6 +133,8 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StranganzahlMax_Eingang", XmlConvert.ToString(m_StranganzahlMax_Eingang))
             p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
             p_writer.WriteElementString("StrangSicherung", XmlConvert.ToString(m_StrangSicherung))
+            p_writer.WriteElementString("maxQuerschnittEingang_qmm", XmlConvert.ToString(maxQuerschnittEingang_qmm))
+            p_writer.WriteElementString("maxQuerschnittAusgang_qmm", XmlConvert.ToString(maxQuerschnittAusgang_qmm))
             If DCAnschluss IsNot Nothing Then
                 p_writer.WriteStartElement("DCAnschluss")
                 DCAnschluss.WriteXml(p_writer)

@@ -521,6 +521,10 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
+        ''' <summary>Kleinster und größter Leiterquerschnitt der DC-Eingangsklemmen in mm² (für den Kabelweg bei Klemmanschluss).</summary>
+        Public Property minEingangsquerschnitt_qmm As Decimal
+        Public Property maxEingangsquerschnitt_qmm As Decimal
+
         ''' <summary>Kopiert die Werte, die nur unter den Importnamen stehen.</summary>
         Private Sub kopiereImportwerte(ByVal p_Wechselrichter As Wechselrichter)
             m_Typ = p_Wechselrichter.m_Typ
@@ -550,6 +554,8 @@ Namespace Galnelio.Artikel
             m_SpeicherIntegriert = p_Wechselrichter.m_SpeicherIntegriert
             m_Speicherleistung = p_Wechselrichter.m_Speicherleistung
             m_Anschluss = p_Wechselrichter.m_Anschluss
+            minEingangsquerschnitt_qmm = p_Wechselrichter.minEingangsquerschnitt_qmm
+            maxEingangsquerschnitt_qmm = p_Wechselrichter.maxEingangsquerschnitt_qmm
         End Sub
 
         ''' <summary>Liest ein Element der Importwerte; False, wenn es keines ist.</summary>
@@ -581,6 +587,8 @@ Namespace Galnelio.Artikel
                 Case "Notstromfaehig" : m_Notstromfaehig = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case "SpeicherIntegriert" : m_SpeicherIntegriert = XmlConvert.ToBoolean(p_reader.ReadElementString())
                 Case "Speicherleistung" : m_Speicherleistung = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "minEingangsquerschnitt_qmm" : minEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "maxEingangsquerschnitt_qmm" : maxEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "Anschluss"
                     m_Anschluss = New Galnelio.Typ.Anschluss
                     m_Anschluss.ReadXml(p_reader)
@@ -617,6 +625,8 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Notstromfaehig", XmlConvert.ToString(m_Notstromfaehig))
             p_writer.WriteElementString("SpeicherIntegriert", XmlConvert.ToString(m_SpeicherIntegriert))
             p_writer.WriteElementString("Speicherleistung", XmlConvert.ToString(m_Speicherleistung))
+            p_writer.WriteElementString("minEingangsquerschnitt_qmm", XmlConvert.ToString(minEingangsquerschnitt_qmm))
+            p_writer.WriteElementString("maxEingangsquerschnitt_qmm", XmlConvert.ToString(maxEingangsquerschnitt_qmm))
             If m_Anschluss IsNot Nothing Then
                 p_writer.WriteStartElement("Anschluss")
                 m_Anschluss.WriteXml(p_writer)
