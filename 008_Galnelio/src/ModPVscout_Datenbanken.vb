@@ -269,7 +269,7 @@ Partial Public Module ModPVscout
 
             If x.Hersteller <> p_Hersteller Then Continue For
             If x.Stringueberwachung <> p_Stingueberwachung Then Continue For
-            If x.AnzZuEinemInverter < p_StraengeAnEinemModulverteiler Then Continue For
+            If x.StranganzahlMax_Eingang < p_StraengeAnEinemModulverteiler Then Continue For
             ' The compensated current is scaled by 1000 and split across the strings on one box.
             ' For example, 8 * 1000 / 4 strings = 2000, which MaxI must reach.
             If x.MaxI < (p_Ver.MaxSysStrInputCurrentCompensated * 1000) / p_StraengeAnEinemModulverteiler Then Continue For
@@ -281,9 +281,9 @@ Partial Public Module ModPVscout
             ' The first entry that passes every filter becomes the starting candidate.
             If y Is Nothing Then y = CType(x.Clone(), Artikel.Modulverteiler)
 
-            ' A candidate is replaced only by a strictly smaller AnzZuEinemInverter, so among
+            ' A candidate is replaced only by a strictly smaller StranganzahlMax_Eingang (the strings the box takes in), so among
             ' equal sizes the first one in the list wins.
-            If x.AnzZuEinemInverter >= y.AnzZuEinemInverter Then Continue For
+            If x.StranganzahlMax_Eingang >= y.StranganzahlMax_Eingang Then Continue For
 
             y = CType(x.Clone(), Artikel.Modulverteiler)
         Next

@@ -27,6 +27,9 @@ Namespace Galnelio.Artikel
                 DCAnschluss = p_Modulverteiler.DCAnschluss
                 maxQuerschnittEingang_qmm = p_Modulverteiler.maxQuerschnittEingang_qmm
                 maxQuerschnittAusgang_qmm = p_Modulverteiler.maxQuerschnittAusgang_qmm
+                Stringueberwachung = p_Modulverteiler.Stringueberwachung
+                MaxI = p_Modulverteiler.MaxI
+                MaxIAnschluss = p_Modulverteiler.MaxIAnschluss
             End If
         End Sub
 
@@ -106,6 +109,12 @@ Namespace Galnelio.Artikel
         Public Property maxQuerschnittEingang_qmm As Double
         Public Property maxQuerschnittAusgang_qmm As Double
 
+        ''' <summary>Gibt an, ob der Verteiler die Strings überwacht.</summary>
+        Public Property Stringueberwachung As Boolean
+        ''' <summary>Höchster Strom je String-Eingang und je Anschluss, in der Einheit, in der die Verteilersuche sie vergleicht (Strom in A mal 1000).</summary>
+        Public Property MaxI As Double
+        Public Property MaxIAnschluss As Double
+
         Public Overrides Function Copy() As Object
             Return New Modulverteiler(Me)
         End Function
@@ -118,6 +127,9 @@ Namespace Galnelio.Artikel
                 Case "StrangSicherung" : m_StrangSicherung = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
                 Case "maxQuerschnittEingang_qmm" : maxQuerschnittEingang_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "maxQuerschnittAusgang_qmm" : maxQuerschnittAusgang_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "Stringueberwachung" : Stringueberwachung = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "MaxI" : MaxI = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "MaxIAnschluss" : MaxIAnschluss = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "DCAnschluss"
                     DCAnschluss = New Galnelio.Typ.Anschluss
                     DCAnschluss.ReadXml(p_reader)
@@ -135,6 +147,9 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StrangSicherung", XmlConvert.ToString(m_StrangSicherung))
             p_writer.WriteElementString("maxQuerschnittEingang_qmm", XmlConvert.ToString(maxQuerschnittEingang_qmm))
             p_writer.WriteElementString("maxQuerschnittAusgang_qmm", XmlConvert.ToString(maxQuerschnittAusgang_qmm))
+            p_writer.WriteElementString("Stringueberwachung", XmlConvert.ToString(Stringueberwachung))
+            p_writer.WriteElementString("MaxI", XmlConvert.ToString(MaxI))
+            p_writer.WriteElementString("MaxIAnschluss", XmlConvert.ToString(MaxIAnschluss))
             If DCAnschluss IsNot Nothing Then
                 p_writer.WriteStartElement("DCAnschluss")
                 DCAnschluss.WriteXml(p_writer)
