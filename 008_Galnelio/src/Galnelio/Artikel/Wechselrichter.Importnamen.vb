@@ -525,6 +525,13 @@ Namespace Galnelio.Artikel
         Public Property minEingangsquerschnitt_qmm As Decimal
         Public Property maxEingangsquerschnitt_qmm As Decimal
 
+        ''' <summary>Ob der Wechselrichter für ein DC-gekoppeltes Speichersystem zugelassen ist.</summary>
+        Public Property DCSpeicherSystemZugelassen As Boolean
+        ''' <summary>Kennung der Batteriefähigkeit, wie die Datenbank sie führt.</summary>
+        Public Property BatterieFaehig As String = String.Empty
+        ''' <summary>Die Kombinationsarten (mit DC-Freischalter: JA, NEIN, GEMISCHT ...), die der Wechselrichter zulässt.</summary>
+        Public Property MoeglicheKombinationsTypen As New List(Of Galnelio.Typ.EntscheidungErweitert)
+
         ''' <summary>Kopiert die Werte, die nur unter den Importnamen stehen.</summary>
         Private Sub kopiereImportwerte(ByVal p_Wechselrichter As Wechselrichter)
             m_Typ = p_Wechselrichter.m_Typ
@@ -556,6 +563,9 @@ Namespace Galnelio.Artikel
             m_Anschluss = p_Wechselrichter.m_Anschluss
             minEingangsquerschnitt_qmm = p_Wechselrichter.minEingangsquerschnitt_qmm
             maxEingangsquerschnitt_qmm = p_Wechselrichter.maxEingangsquerschnitt_qmm
+            DCSpeicherSystemZugelassen = p_Wechselrichter.DCSpeicherSystemZugelassen
+            BatterieFaehig = p_Wechselrichter.BatterieFaehig
+            MoeglicheKombinationsTypen = New List(Of Galnelio.Typ.EntscheidungErweitert)(p_Wechselrichter.MoeglicheKombinationsTypen)
         End Sub
 
         ''' <summary>Liest ein Element der Importwerte; False, wenn es keines ist.</summary>
@@ -589,6 +599,25 @@ Namespace Galnelio.Artikel
                 Case "Speicherleistung" : m_Speicherleistung = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "minEingangsquerschnitt_qmm" : minEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
                 Case "maxEingangsquerschnitt_qmm" : maxEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "DCSpeicherSystemZugelassen" : DCSpeicherSystemZugelassen = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString(), False)
+                Case "BatterieFaehig" : BatterieFaehig = p_reader.ReadElementString()
+                Case "MoeglicheKombinationsTypen"
+                    MoeglicheKombinationsTypen = New List(Of Galnelio.Typ.EntscheidungErweitert)
+                    If p_reader.IsEmptyElement Then
+                        p_reader.ReadElementString()
+                    Else
+                        p_reader.ReadStartElement("MoeglicheKombinationsTypen")
+                        Do Until p_reader.LocalName = "MoeglicheKombinationsTypen" And p_reader.NodeType = XmlNodeType.EndElement
+                            If p_reader.NodeType = XmlNodeType.Element Then
+                                Dim l_Typ As New Galnelio.Typ.EntscheidungErweitert()
+                                l_Typ.ReadXml(p_reader)
+                                MoeglicheKombinationsTypen.Add(l_Typ)
+                            ElseIf Not p_reader.Read() Then
+                                Exit Select
+                            End If
+                        Loop
+                        p_reader.ReadEndElement()
+                    End If
                 Case "Anschluss"
                     m_Anschluss = New Galnelio.Typ.Anschluss
                     m_Anschluss.ReadXml(p_reader)
@@ -627,6 +656,15 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("Speicherleistung", XmlConvert.ToString(m_Speicherleistung))
             p_writer.WriteElementString("minEingangsquerschnitt_qmm", XmlConvert.ToString(minEingangsquerschnitt_qmm))
             p_writer.WriteElementString("maxEingangsquerschnitt_qmm", XmlConvert.ToString(maxEingangsquerschnitt_qmm))
+            p_writer.WriteElementString("DCSpeicherSystemZugelassen", XmlConvert.ToString(DCSpeicherSystemZugelassen))
+            p_writer.WriteElementString("BatterieFaehig", BatterieFaehig)
+            p_writer.WriteStartElement("MoeglicheKombinationsTypen")
+            For Each l_Typ As Galnelio.Typ.EntscheidungErweitert In MoeglicheKombinationsTypen
+                p_writer.WriteStartElement("EntscheidungErweitert")
+                l_Typ.WriteXml(p_writer)
+                p_writer.WriteEndElement()
+            Next
+            p_writer.WriteEndElement()
             If m_Anschluss IsNot Nothing Then
                 p_writer.WriteStartElement("Anschluss")
                 m_Anschluss.WriteXml(p_writer)
