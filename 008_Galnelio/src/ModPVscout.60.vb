@@ -277,7 +277,7 @@ Partial Module ModPVscout
     Private Sub SetSpannungsabfallAbHV()
 
         Dim p_Leitungswiderstand As Decimal
-        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Material, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Kabelquerschnitt_qmm, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Laenge_m, New Decimal(20))
+        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Laenge_m, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Kabelquerschnitt_qmm, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.KabelMaterial, New Decimal(20))
 
         CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbHV.Spannungsabfall = Galnelio.Elektrotechnik.Spannungsfall.SpannungsabfallGesamtEinphasig_Prozent(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).WechselrichterNennleistung_Summe_Watt, 1, p_Leitungswiderstand, 230)
     End Sub
@@ -285,7 +285,7 @@ Partial Module ModPVscout
     Private Sub SetSpannungsabfallAbZaehler()
 
         Dim p_Leitungswiderstand As Decimal
-        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Material, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Kabelquerschnitt_qmm, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Laenge_m, New Decimal(20))
+        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Laenge_m, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Kabelquerschnitt_qmm, CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.KabelMaterial, New Decimal(20))
 
         CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).HauptleitungAbZaehler.Spannungsabfall =
             Galnelio.Elektrotechnik.Spannungsfall.SpannungsabfallGesamtEinphasig_Prozent(CType(g_projekt.ACAnschlussPlan, Galnelio.ACAnschlussPlan.ACAnschlussPlan).WechselrichterNennleistung_Summe_Watt, 1, p_Leitungswiderstand, 230)
@@ -298,7 +298,7 @@ Partial Module ModPVscout
     Private Sub SetspannungsabfallWR(ByRef p_itemWechselrichter As Galnelio.ACAnschlussPlan.ItemWechselrichter)
         Dim p_Leitungswiderstand As Decimal
 
-        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(p_itemWechselrichter.Material, p_itemWechselrichter.Kabelquerschnitt_qmm, p_itemWechselrichter.Laenge_m, New Decimal(20))
+        p_Leitungswiderstand = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(p_itemWechselrichter.Laenge_m, p_itemWechselrichter.Kabelquerschnitt_qmm, p_itemWechselrichter.KabelMaterial, New Decimal(20))
 
         ' A single-phase inverter is calculated with its full power. Otherwise a third of the
         ' power goes into the single-phase total formula. Example: 9000 W / 3 = 3000 W per phase
