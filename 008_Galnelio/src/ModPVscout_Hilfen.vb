@@ -433,7 +433,7 @@ Partial Public Module ModPVscout
     End Function
 
     ''' <summary>Marks the project as changed since it was created, loaded or saved.</summary>
-    Private Sub setProjektGeaendert()
+    Public Sub setProjektGeaendert()
         g_projekt.Geaendert = True
     End Sub
 
