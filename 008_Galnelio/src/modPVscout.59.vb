@@ -56,7 +56,7 @@ Partial Module ModPVscout
             ' culture, so the decimal separator follows the thread culture.
             xmlWriter.WriteElementString(dictSprache(320894), CStr(liste(i).Laenge / 1000D))
             xmlWriter.WriteElementString(dictSprache(320900), CStr(liste(i).Breite / 1000D))
-            xmlWriter.WriteElementString(dictSprache(25442), CStr(liste(i).Hoehe / 1000D))
+            xmlWriter.WriteElementString(dictSprache(25442), CStr(liste(i).Dicke_mm / 1000D))
             xmlWriter.WriteEndElement()
             ' This call fills hersteller while modules are written, so the manufacturer section
             ' below must come after this loop.
