@@ -136,7 +136,7 @@ Partial Public Module ModPVscout
 		' Holds the lock on sender while both the current roof and the roof table are switched, so
 		' they change together.
 		Monitor.Enter(sender)
-		g_projekt.Daecher.SetAktuellesDach(DirectCast(dach, Dachzeichnung))
+		setzeSelektiertesDachID(DirectCast(dach, Dachzeichnung).ID)
 		SetDachTabelle(DirectCast(dach, Dachzeichnung).ID)
 		Monitor.Exit(sender)
 	End Sub

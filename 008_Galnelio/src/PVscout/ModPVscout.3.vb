@@ -155,7 +155,7 @@ Partial Public Module ModPVscout
 
             Try
 
-                g_projekt.Daecher.Ersetzen(dachZeichnung.Dachzeichnung.Kopie(dachZeichnung.Dachzeichnung.ID, False, True))
+                g_projekt.Daecher.aktualisiereDach(dachZeichnung.Dachzeichnung.Kopie(dachZeichnung.Dachzeichnung.ID, False, True))
                 AktualisiereDachAuswahl(dachZeichnung.Dachzeichnung.Name)
 
             Catch ex As Exception
