@@ -193,7 +193,7 @@ Partial Public Module ModPVscout
     ''' in a mode other than Modulbelegung are passed.
     ''' </summary>
     Private Sub PVObjektPositionAktivieren(Optional ByRef p_RoofElemente As Galnelio.Dachzeichnung.RoofElemente = Nothing)
-        If p_RoofElemente IsNot Nothing AndAlso p_RoofElemente.DachModus <> Galnelio.Dachzeichnung.enumDachModus.Modulbelegung Then
+        If p_RoofElemente IsNot Nothing AndAlso p_RoofElemente.DachModus <> Galnelio.Dachzeichnung.enumDachModus.ModulEbene Then
             PVObjektPositionDeaktivieren(Nothing)
             g_dlgMain.PVObjektPosition.Visible = False
         Else
