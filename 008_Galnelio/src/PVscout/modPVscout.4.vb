@@ -190,7 +190,7 @@ Partial Public Module ModPVscout
 
     ''' <summary>
     ''' When no roof elements are passed, the control is shown. It is hidden only when roof elements
-    ''' in a mode other than Modulbelegung are passed.
+    ''' in a mode other than the module layer (ModulEbene) are passed.
     ''' </summary>
     Private Sub PVObjektPositionAktivieren(Optional ByRef p_RoofElemente As Galnelio.Dachzeichnung.RoofElemente = Nothing)
         If p_RoofElemente IsNot Nothing AndAlso p_RoofElemente.DachModus <> Galnelio.Dachzeichnung.enumDachModus.ModulEbene Then
