@@ -122,7 +122,7 @@ Partial Public Module ModPVscout
     Public Sub initModulHersteller(ByRef p_comboModulHersteller As Galnelio.Controls.ComboBox)
 
         Dim intIndex As Integer
-        Dim arrPVModule As Galnelio.Artikel.PVModul() = DirectCast(getPVModulDatabase().getArtikel, Galnelio.Artikel.PVModul())
+        Dim arrPVModule As Galnelio.Artikel.PVModul() = getPVModulDatabase()?.ToArray()
 
         If arrPVModule Is Nothing = False Then
 
