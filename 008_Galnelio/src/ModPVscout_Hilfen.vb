@@ -501,4 +501,9 @@ Partial Public Module ModPVscout
         Return werte.ToArray()
     End Function
 
+    ''' <summary>Whether a file is a project file: its extension is the project file extension (getProjektdateiendung).</summary>
+    Private Function IstProjektDatei(ByVal p_Dateiname As String) As Boolean
+        Return String.Equals(IO.Path.GetExtension(p_Dateiname).TrimStart("."c), getProjektdateiendung(), StringComparison.OrdinalIgnoreCase)
+    End Function
+
 End Module
