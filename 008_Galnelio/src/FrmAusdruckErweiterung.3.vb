@@ -20,37 +20,37 @@ Partial Public Class FrmAusdruckErweiterung
     Private Function getPictureBoxByIndex(index As Integer) As Galnelio.Controls.PictureBox
         Select Case index
             Case 1
-                Return tbBild1
+                Return PicGruppe1_1
             Case 2
-                Return tbBild2
+                Return PicGruppe1_2
             Case 3
-                Return tbBild3
+                Return PicGruppe1_3
             Case 4
-                Return tbBild4
+                Return PicGruppe1_4
             Case 5
-                Return tbBild5
+                Return PicGruppe1_5
             Case 6
-                Return tbBild6
+                Return PicGruppe1_6
             Case 7
-                Return tbBild7
+                Return PicGruppe1_7
             Case 8
-                Return tbBild8
+                Return PicGruppe1_8
             Case 9
-                Return tbBild9
+                Return PicGruppe2_1
             Case 10
-                Return tbBild10
+                Return PicGruppe2_2
             Case 11
-                Return tbBild11
+                Return PicGruppe2_3
             Case 12
-                Return tbBild12
+                Return PicGruppe2_4
             Case 13
-                Return tbBild13
+                Return PicGruppe2_5
             Case 14
-                Return tbBild14
+                Return PicGruppe2_6
             Case 15
-                Return tbBild15
+                Return PicGruppe2_7
             Case 16
-                Return tbBild16
+                Return PicGruppe2_8
             Case Else
                 Return Nothing
         End Select
@@ -59,37 +59,37 @@ Partial Public Class FrmAusdruckErweiterung
     Private Function getTextBoxByIndex(index As Integer) As Galnelio.Controls.TextBox
         Select Case index
             Case 1
-                Return tbBeschreibung1
+                Return TboGruppe1_1
             Case 2
-                Return tbBeschreibung2
+                Return TboGruppe1_2
             Case 3
-                Return tbBeschreibung3
+                Return TboGruppe1_3
             Case 4
-                Return tbBeschreibung4
+                Return TboGruppe1_4
             Case 5
-                Return tbBeschreibung5
+                Return TboGruppe1_5
             Case 6
-                Return tbBeschreibung6
+                Return TboGruppe1_6
             Case 7
-                Return tbBeschreibung7
+                Return TboGruppe1_7
             Case 8
-                Return tbBeschreibung8
+                Return TboGruppe1_8
             Case 9
-                Return tbBeschreibung9
+                Return TboGruppe2_1
             Case 10
-                Return tbBeschreibung10
+                Return TboGruppe2_2
             Case 11
-                Return tbBeschreibung11
+                Return TboGruppe2_3
             Case 12
-                Return tbBeschreibung12
+                Return TboGruppe2_4
             Case 13
-                Return tbBeschreibung13
+                Return TboGruppe2_5
             Case 14
-                Return tbBeschreibung14
+                Return TboGruppe2_6
             Case 15
-                Return tbBeschreibung15
+                Return TboGruppe2_7
             Case 16
-                Return tbBeschreibung16
+                Return TboGruppe2_8
             Case Else
                 Return Nothing
         End Select

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Die Namen, unter denen die Teile des Dialogs Ausdruckerweiterung die Bilder und ihre Löschknöpfe
 ''' rufen; jeder führt auf das Steuerelement, das der Designer dafür anlegt (Bild n = PicGruppe1_n,
-''' btnDeleteBild n = btnDelete n).
+''' btnDeleteBild n = ButGruppe1_n, ab 9 ButGruppe2_n-8).
 ''' </summary>
 Partial Class FrmAusdruckErweiterung
 
@@ -55,97 +55,97 @@ Partial Class FrmAusdruckErweiterung
 
     Private ReadOnly Property btnDeleteBild1 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete1
+            Return Me.ButGruppe1_1
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild2 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete2
+            Return Me.ButGruppe1_2
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild3 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete3
+            Return Me.ButGruppe1_3
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild4 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete4
+            Return Me.ButGruppe1_4
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild5 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete5
+            Return Me.ButGruppe1_5
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild6 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete6
+            Return Me.ButGruppe1_6
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild7 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete7
+            Return Me.ButGruppe1_7
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild8 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete8
+            Return Me.ButGruppe1_8
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild9 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete9
+            Return Me.ButGruppe2_1
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild10 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete10
+            Return Me.ButGruppe2_2
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild11 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete11
+            Return Me.ButGruppe2_3
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild12 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete12
+            Return Me.ButGruppe2_4
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild13 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete13
+            Return Me.ButGruppe2_5
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild14 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete14
+            Return Me.ButGruppe2_6
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild15 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete15
+            Return Me.ButGruppe2_7
         End Get
     End Property
 
     Private ReadOnly Property btnDeleteBild16 As Galnelio.Controls.ButtonLanguage
         Get
-            Return Me.btnDelete16
+            Return Me.ButGruppe2_8
         End Get
     End Property
 
@@ -164,5 +164,20 @@ Partial Class FrmAusdruckErweiterung
     Private Function getBilderText(ByVal p_index As Integer) As Galnelio.Controls.TextBox
         Return getTextBoxByIndex(p_index)
     End Function
+
+    ''' <summary>Die Druckdaten der eigenen Seiten des Projekts, die der Dialog liest und schreibt.</summary>
+    Private Property DruckdatenEigeneSeitenGlobal As Galnelio.Druck.DruckdatenEigeneSeiten
+        Get
+            Return ModPVscout.getDruckdatenEigeneSeiten()
+        End Get
+        Set(value As Galnelio.Druck.DruckdatenEigeneSeiten)
+            ModPVscout.setDruckdatenEigeneSeiten(value)
+        End Set
+    End Property
+
+    ''' <summary>Vor dem Drucken: die Eingaben des Dialogs in die Druckdaten übernehmen.</summary>
+    Private Sub btnStartPrinting_Click()
+        leseWerte()
+    End Sub
 
 End Class

@@ -11,7 +11,7 @@ Partial Public Class PrintRangeDachzeichnung
     ''' that page. Within each case, later calls paint over earlier ones, so call order is stacking
     ''' order. Always returns True; a failure surfaces as an exception, never as False.
     ''' </summary>
-    Private Function drucke_DachzeichnungSkizze(ByVal p_printingArea As RectangleF, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Dachseite As DachSeite) As Boolean
+    Private Function drucke_DachzeichnungSkizze(ByVal p_printingArea As RectangleF, ByVal p_DDZ As DatenDachzeichnung, ByVal p_Dachseite As DachSeite) As Boolean
 
         Dim arrayBuegelMitte As GraphicsPath()                  'GraphigsPath zur Modulklammer mitte
         Dim arrayBuegelOben As GraphicsPath()                   'GraphigsPath zur Modulklammer oben
@@ -109,9 +109,9 @@ Partial Public Class PrintRangeDachzeichnung
         abstandVorne = 0
 
         'Berechnet werden nun hier die benötigte Koordinaten
-        ExportPointArray = p_DDZ.getDachkonturPunkte()
-        arraySparren = p_DDZ.getSparren(-1)
-        arrayPfetten = p_DDZ.getPfetten(-1)
+        ExportPointArray = p_DDZ.getDachEckpunkteVonLinksUnten_m()
+        arraySparren = p_DDZ.getSparrenEckpunkteVonLinksUnten_m(-1)
+        arrayPfetten = p_DDZ.getPfettenEckpunkteVonLinksUnten_m(-1)
 
         ' The purlin paths are moved 0.1 upward in place before drawing. GraphicsPath.Transform
         ' changes the path itself, so the shift applies to the paths returned by getPfetten.
@@ -123,9 +123,9 @@ Partial Public Class PrintRangeDachzeichnung
             Next
         End If
 
-        arrayModulFelder = p_DDZ.getModulfelder(-1)
-        arraySchienen = p_DDZ.getSchienen(-1)
-        arrayquerSchiene = p_DDZ.getQuerschienen(-1)
+        arrayModulFelder = p_DDZ.getPVModulfelderEckpunkteVonLinksUnten_m(-1)
+        arraySchienen = p_DDZ.getSchienenEckpunkteVonLinksUnten_m(-1)
+        arrayquerSchiene = p_DDZ.getQuerSchienenEckpunkteVonLinksUnten_m(-1)
 
         arrayGestell = Nothing
         ' Frame rails are drawn only for Obrotor (except Trapez), ReLight east-west and Zenlalio
@@ -136,12 +136,12 @@ Partial Public Class PrintRangeDachzeichnung
             arrayGestell = p_DDZ.getGestellSchienen(-1)
         End If
 
-        arrayPVModule = p_DDZ.getPVModule(-1)
-        arrayModuleHoch = p_DDZ.getPVModuleHochkant(-1)
-        arrayModuleQuer = p_DDZ.getPVModuleQuer(-1)
+        arrayPVModule = p_DDZ.getPVModuleEckpunkteVonLinksUnten_m(-1)
+        arrayModuleHoch = p_DDZ.getPVModuleHochEckpunkteVonLinksUnten_m(-1)
+        arrayModuleQuer = p_DDZ.getPVModuleQuerEckpunkteVonLinksUnten_m(-1)
         listeStrangverschaltungsFarben = p_DDZ.getStrangverschaltungStrangFarben(m_schwarzweiss)
         listeStrangverschaltungsString = p_DDZ.getStrangverschaltungModulbezeichnungen()
-        arrayStoerObjekte = p_DDZ.getStoerobjekte(-1)
+        arrayStoerObjekte = p_DDZ.getStoerobjekteEckpunkteVonLinksUnten_m(-1)
         liste_Stoerobjektenamen = p_DDZ.getStoerobjekteNamen()
         liste_Stoerobjektebilder = p_DDZ.getStoerobjekteBilder()
         ' Obstacle images follow the print setting Druckeinstellungen.Schwarzweiss. Module colours
@@ -149,18 +149,18 @@ Partial Public Class PrintRangeDachzeichnung
         liste_Stoerobjektebilder = CType(Me.Engine, Galnelio.PVscout.PrintEngine).transformStoerobjekteBilderToSW(liste_Stoerobjektebilder, Druckeinstellungen.Schwarzweiss)
         listeSchatten = p_DDZ.ListeSchatten
         arrayLattungKonter = p_DDZ.getKonterlattung()
-        arrayQuerLattung = p_DDZ.getQuerlattung()
-        arrayBuegelOben = p_DDZ.getBuegelOben()
-        arrayBuegelUnten = p_DDZ.getBuegelProfil()
-        arrayBuegelMitte = p_DDZ.getBuegelGlas()
-        arrayFirstBlechLinks = p_DDZ.getFirstBlechLinks()
-        arrayFirstBlechMitte = p_DDZ.getFirstBlechMitte()
-        arrayFirstBlechRechts = p_DDZ.getFirstBlechRechts()
-        arraySeitenBlechLinks = p_DDZ.getSeitenBlechLinks()
-        arraySeitenBlechRechts = p_DDZ.getSeitenBlechRechts()
-        arraySeitenBlechObenLinks = p_DDZ.getSeitenBlechObenLinks()
-        arraySeitenBlechObenRechts = p_DDZ.getSeitenBlechObenRechts()
-        arrayTraufschuerze = p_DDZ.getTraufschuerze()
+        arrayQuerLattung = p_DDZ.getQuerlattungAlleEckpunkteVonLinksUnten_m()
+        arrayBuegelOben = p_DDZ.getBuegelObenAlleEckpunkteVonLinksUnten_m()
+        arrayBuegelUnten = p_DDZ.getBuegelProfilAlleEckpunkteVonLinksUnten_m()
+        arrayBuegelMitte = p_DDZ.getBuegelGlasAlleEckpunkteVonLinksUnten_m()
+        arrayFirstBlechLinks = p_DDZ.getFirstBlechLinksAlleEckpunkteVonLinksUnten_m()
+        arrayFirstBlechMitte = p_DDZ.getFirstBlechMitteAlleEckpunkteVonLinksUnten_m()
+        arrayFirstBlechRechts = p_DDZ.getFirstBlechRechtsAlleEckpunkteVonLinksUnten_m()
+        arraySeitenBlechLinks = p_DDZ.getSeitenBlechLinksAlleEckpunkteVonLinksUnten_m()
+        arraySeitenBlechRechts = p_DDZ.getSeitenBlechRechtsAlleEckpunkteVonLinksUnten_m()
+        arraySeitenBlechObenLinks = p_DDZ.getSeitenBlechObenLinksAlleEckpunkteVonLinksUnten_m()
+        arraySeitenBlechObenRechts = p_DDZ.getSeitenBlechObenRechtsAlleEckpunkteVonLinksUnten_m()
+        arrayTraufschuerze = p_DDZ.getTraufschuerzeAlleEckpunkteVonLinksUnten_m()
 
         liste_Stoerobjekteskizze = New List(Of GraphicsPath)
         listeSkizzennamen = New List(Of String)
@@ -195,8 +195,8 @@ Partial Public Class PrintRangeDachzeichnung
 
         arrayDachhakenGesetzt = p_DDZ.getDachhakenGesetzt()
         arrayDachhakenPunkte = p_DDZ.getDachhakenPositionen()
-        arrayStrangKabel = p_DDZ.getStrangKabel(-1)
-        arrayStrangAnschluesse = p_DDZ.getStrangAnschluesse(-1)
+        arrayStrangKabel = p_DDZ.getKabelZwischenAnschlussDosenEckpunkteVonLinksUnten_m(-1)
+        arrayStrangAnschluesse = p_DDZ.getAnschlussDosenEckpunkteVonLinksUnten_m(-1)
         arrayModulflaecheHoch = p_DDZ.getModulflaechenHochkant(-1)
         arrayModulflaecheQuer = p_DDZ.getModulflaechenQuer(-1)
 

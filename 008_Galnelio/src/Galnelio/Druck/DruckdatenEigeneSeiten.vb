@@ -12,6 +12,7 @@ Namespace Galnelio.Druck
         Public Property Freitext As String = String.Empty
         Public Property Bilderliste As List(Of Image) = New List(Of Image)
         Public Property Bildertextliste As List(Of String) = New List(Of String)
+        Public Property LogoPfad As String = String.Empty
 
         Public Function GetSchema() As Schema.XmlSchema Implements Serialization.IXmlSerializable.GetSchema
             Return Nothing
@@ -32,6 +33,8 @@ Namespace Galnelio.Druck
                     Select Case p_reader.LocalName
                         Case "Freitext"
                             Freitext = p_reader.ReadElementString()
+                        Case "LogoPfad"
+                            LogoPfad = p_reader.ReadElementString()
                         Case "Bild"
                             Bildertextliste.Add(If(p_reader.GetAttribute("Text"), String.Empty))
                             Bilderliste.Add(Galnelio.Helper.XML.XMLStringToImage(p_reader.ReadElementString()))
@@ -47,6 +50,7 @@ Namespace Galnelio.Druck
 
         Public Sub WriteXml(ByVal p_writer As XmlWriter) Implements Serialization.IXmlSerializable.WriteXml
             p_writer.WriteElementString("Freitext", If(Freitext, String.Empty))
+            p_writer.WriteElementString("LogoPfad", If(LogoPfad, String.Empty))
             If Bilderliste Is Nothing Then Return
             For i As Integer = 0 To Bilderliste.Count - 1
                 p_writer.WriteStartElement("Bild")

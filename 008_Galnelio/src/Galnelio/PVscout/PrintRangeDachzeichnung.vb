@@ -355,7 +355,7 @@ Partial Public Class PrintRangeDachzeichnung
 #End Region
 
     ''' <summary>Referenz auf die Dachzeichnung, die gedruckt werden soll</summary>
-    Private m_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung
+    Private m_DDZ As Global.PVscout.Dachzeichnung.DatenDachzeichnung
 
 
 #Region "Masspfeile"
