@@ -39,7 +39,7 @@ Partial Public Class FrmMain
         Dim PVGenerator_Dachnamen As New List(Of String)
 
         'Für jedes Dach nun die Anzahl der Module ermitteln
-        For Each dz As Galnelio.Dachzeichnung.Data.Dachzeichnung In ModPVscout.getDaecher()
+        For Each dz As Global.PVscout.Dachzeichnung.DatenDachzeichnung In ModPVscout.getDaecher()
             If Not dz Is Nothing Then
                 If Not dz.Modul Is Nothing Then
                     ' A roof whose ID equals p_DachIDZuModulanzahl is listed even when its stored

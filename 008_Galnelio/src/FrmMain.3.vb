@@ -33,16 +33,16 @@ Partial Public Class FrmMain
     Public Sub prepareEvents()
         ' Each call adds another set of handlers, so calling this twice makes every drop import
         ' twice.
-        AddHandler Me.Banner.Links.DragDrop, AddressOf EventDragDrop
-        AddHandler Me.Banner.Mitte.DragDrop, AddressOf EventDragDrop
-        AddHandler Me.Banner.Rechts.DragDrop, AddressOf EventDragDrop
+        AddHandler Me.userBanner.picLogo.DragDrop, AddressOf EventDragDrop
+        AddHandler Me.userBanner.picLogoMiddle.DragDrop, AddressOf EventDragDrop
+        AddHandler Me.userBanner.picLogoRight.DragDrop, AddressOf EventDragDrop
 
-        AddHandler Me.Banner.Links.DragEnter, AddressOf EventDragEnter
-        AddHandler Me.Banner.Mitte.DragEnter, AddressOf EventDragEnter
-        AddHandler Me.Banner.Rechts.DragEnter, AddressOf EventDragEnter
+        AddHandler Me.userBanner.picLogo.DragEnter, AddressOf EventDragEnter
+        AddHandler Me.userBanner.picLogoMiddle.DragEnter, AddressOf EventDragEnter
+        AddHandler Me.userBanner.picLogoRight.DragEnter, AddressOf EventDragEnter
 
-        AddHandler Me.Banner.DragDrop, AddressOf EventDragDrop
-        AddHandler Me.Banner.DragEnter, AddressOf EventDragEnter
+        AddHandler Me.userBanner.DragDrop, AddressOf EventDragDrop
+        AddHandler Me.userBanner.DragEnter, AddressOf EventDragEnter
     End Sub
 
     Public Sub DragDropProjektData(sender As Object, e As System.EventArgs, strArray() As String)
@@ -91,7 +91,7 @@ Partial Public Class FrmMain
     Private Function getOffsetWithoutBanner() As Integer
         ' For example, a banner 60 pixels high gives 98; a banner taller than 158 gives a negative
         ' offset.
-        Return 158 - Me.Banner.Size.Height
+        Return 158 - Me.userBanner.Size.Height
     End Function
 
 

@@ -229,7 +229,7 @@ Partial Public Class PrintRangeDCPlan
 
         Dim y_abstandFusszeilebreich As Single
         Dim m_DachInfo As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
-        Dim Dachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        Dim Dachzeichnung As Global.PVscout.Dachzeichnung.DatenDachzeichnung
 
         p_printingArea = DCPlanDruckeKopfzeile(p_printingArea)
 

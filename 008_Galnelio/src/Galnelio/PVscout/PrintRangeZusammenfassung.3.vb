@@ -24,7 +24,7 @@ Namespace Galnelio.PVscout
       Dim wHoeheAlu As Single
       Dim wHoeheAndere As Single
 
-      For Each DDZ As Global.Galnelio.Dachzeichnung.Data.Dachzeichnung In m_DDZ
+      For Each DDZ As Global.PVscout.Dachzeichnung.DatenDachzeichnung In m_DDZ
 
         ' Only drawings whose frame system's maker name contains the localized text get a block,
         ' and the match is case-sensitive. A GestellTyp of another type makes DirectCast throw
