@@ -26,33 +26,33 @@ Partial Public Class PrintRangeAuslegung
         p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), p_verschaltung.Wechselrichter.Bezeichnung, Labelwidth, "", 0)
 
         ' The rating is divided by 1000, so 5000 prints as 5.
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(p_verschaltung.Wechselrichter.NennleistungDC / 1000D)) & " " & Me.PrintEngine.getText(""), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(p_verschaltung.Wechselrichter.NennleistungDC / 1000D)) & " " & Me.PrintEngine.getText(""), Labelwidth, "", 0)
 
         ' The capped output row appears only under the 70 % or 60 % rule. With no feed-in
         ' management or no rule set, the row is skipped.
         If Global.ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SIEBZIG_PROZENT_REGEL Then
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.cHelper.toFormatedString(CDbl(p_verschaltung.DieOptimierteNennleistung(0.7))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.Format.Format2Dezimal(CDbl(p_verschaltung.DieOptimierteNennleistung(0.7))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
         ElseIf Global.ModPVscout.g_projekt.Einspeisemanagement IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung IsNot Nothing AndAlso Global.ModPVscout.g_projekt.Einspeisemanagement.Einspeiseregelung = Galnelio.Typ.Einspeiseregelung.SECHSZIG_PROZENT_REGEL Then
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.cHelper.toFormatedString(CDbl(p_verschaltung.DieOptimierteNennleistung(0.6))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText("strNennleistung"), Galnelio.Helper.Format.Format2Dezimal(CDbl(p_verschaltung.DieOptimierteNennleistung(0.6))) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
         End If
 
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(_Wechselrichter.NennleistungAC / 1000D)) & " " & Me.PrintEngine.getText("strUEinheitkWp"), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(_Wechselrichter.NennleistungAC / 1000D)) & " " & Me.PrintEngine.getText("strUEinheitkWp"), Labelwidth, "", 0)
 
         ' Multiplied by 100, so 0.965 prints as 96.5.
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(_Wechselrichter.Wirkungsgrad * 100D)) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(_Wechselrichter.Wirkungsgrad * 100D)) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
         p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), "" & CStr(_Wechselrichter.AnzahlMPPTracker), Labelwidth, "", 0)
 
         ' CType throws InvalidCastException unless the inverter is a
         ' PVscout.Artikel.Wechselrichter.
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(CType(p_verschaltung.Wechselrichter, Global.PVscout.Artikel.Wechselrichter).MaxDCSpannung)), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(CType(p_verschaltung.Wechselrichter, Global.PVscout.Artikel.Wechselrichter).MaxDCSpannung)), Labelwidth, "", 0)
 
         If Global.ModPVscout.g_projekt.istBlindleistungAktiv Then
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.cHelper.toFormatedString(CDbl(Global.ModPVscout.g_projekt.get_Blindleistungs_Faktor())), Labelwidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(Global.ModPVscout.g_projekt.get_Blindleistungs_Faktor())), Labelwidth, "", 0)
         End If
 
         _Wechselrichter = Nothing

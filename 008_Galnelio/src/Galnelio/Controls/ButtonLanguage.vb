@@ -374,10 +374,13 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(True)> _
         <System.ComponentModel.DefaultValue(GetType(Drawing.Color), "Black")> _
         <System.ComponentModel.Description("Die Border Farbe")> _
-        Private ReadOnly Property BorderColor() As Drawing.Color
+        Public Property BorderColor() As Drawing.Color
             Get
                 Return m_BorderColor
             End Get
+            Set(ByVal value As Drawing.Color)
+                setBorderColor(value)
+            End Set
         End Property
         ''' <summary>
         ''' Für interne Zwecke den Border Color Set möglich machen

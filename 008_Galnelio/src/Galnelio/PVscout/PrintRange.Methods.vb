@@ -36,7 +36,7 @@ Namespace Galnelio.PVscout
         Dim m_aktuelleSeiteWegenDenKabelStrecken As Integer = 0
         Dim m_wieVieleSeiteWegenDenKabelStrecken As Integer = 0
 
-        Dim m_arrVerschaltungen As List(Of Verschaltung)
+        Dim m_arrVerschaltungen As List(Of Auslegung.Verschaltung)
         Dim m_arrVerschaltungenWieOft As List(Of Integer)
         Dim m_AuslegungID As Integer
         Dim m_AuslegungenProBlatt As Integer ' Wie viele unterschiedliche Gruppen befinden sich auf einem Blatt
@@ -258,9 +258,9 @@ Namespace Galnelio.PVscout
 
         Public Sub initFonts()
 
-            m_fontsKey = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Bold)
-            m_fontsValue = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
-            m_fontsUnit = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
+            m_fontsKey = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Bold)
+            m_fontsValue = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
+            m_fontsUnit = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
 
         End Sub
 

@@ -47,8 +47,8 @@ Partial Public Class PrintRangeAuslegung
 
         ' The upper and lower counts are placed symmetrically at -abstand_mm and +abstand_mm. They
         ' use the same x offset as the cable label below, so the two line up.
-        Me.druckeAnzahlStraengeZweiFelder(-breite_mm / 2, anzahlStraengeOben, anzahlStraengeUnten, -abstand_mm, abstand_mm)
-        Me.druckeKabelstrecke(-breite_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breite_mm / 2, anzahlStraengeOben, anzahlStraengeUnten, -abstand_mm, abstand_mm)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breite_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengeModulverteiler2Modulverteiler1(p_kabelstreckeStr As String, _
@@ -63,8 +63,8 @@ Partial Public Class PrintRangeAuslegung
             anzahlStraenge = p_verschaltung.Modulverteiler2.Count
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengeYSteckerModulverteiler2(p_kabelstreckeStr As String, _
@@ -95,8 +95,8 @@ Partial Public Class PrintRangeAuslegung
             End If
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengeModulverteiler1Wechselrichter(p_kabelstreckeStr As String, _
@@ -110,8 +110,8 @@ Partial Public Class PrintRangeAuslegung
             anzahlStraenge = p_verschaltung.Modulverteiler1.Count
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengeModulverteiler1DCTrennschalter(p_kabelstreckeStr As String, _
@@ -124,8 +124,8 @@ Partial Public Class PrintRangeAuslegung
             anzahlStraenge = p_verschaltung.Modulverteiler1.Count
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengePVGeneratorModulverteiler1(p_kabelstreckeStr As String, _
@@ -144,8 +144,8 @@ Partial Public Class PrintRangeAuslegung
             Next
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengeYSteckerModulverteiler1(p_kabelstreckeStr As String, _
@@ -175,8 +175,8 @@ Partial Public Class PrintRangeAuslegung
             End If
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     Private Sub druckeVerkabelungAnzahlStraengePVGeneratorModulverteiler2(p_kabelstreckeStr As String, _
@@ -197,8 +197,8 @@ Partial Public Class PrintRangeAuslegung
             End If
         End If
 
-        Me.druckeAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
-        Me.druckeKabelstrecke(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
+        Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
+        Me.zeichneVerkabelungStreckeBezeichnung(-breiteModulverteiler_mm / 2, p_kabelstreckeStr)
     End Sub
 
     ''' <summary>

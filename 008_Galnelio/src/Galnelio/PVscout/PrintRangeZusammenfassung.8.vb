@@ -68,7 +68,7 @@ Partial Public Class PrintRangeZusammenfassung
             textGroesse = Me.PrintEngine.MeasureString(Text, m_fontsKey)
             ' The rectangle is only as wide as the measured text plus 5, so the name stays on one
             ' line. The line height comes from what was actually drawn.
-            gedruckteGroesse = Me.PrintEngine.doPrintText(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+            gedruckteGroesse = Me.PrintEngine.doPrintTextAndMeasure(Text, m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
             dachZeilenHoehe = gedruckteGroesse.Height
             p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 
@@ -114,7 +114,7 @@ Partial Public Class PrintRangeZusammenfassung
         '   Gesamtanlage
         '-----------------------------------------
         textGroesse = Me.PrintEngine.MeasureString(Me.PrintEngine.GetText("Gesamtanlage"), m_fontsKey)
-        gedruckteGroesse = Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
+        gedruckteGroesse = Me.PrintEngine.doPrintTextAndMeasure(Me.PrintEngine.GetText("Gesamtanlage"), m_fontsKey, Brushes.Black, New RectangleF(p_printingArea.X, p_printingArea.Y, textGroesse.Width + 5, p_printingArea.Height), Alignment.Left)
         dachZeilenHoehe = gedruckteGroesse.Height
         p_printingArea = Me.doNewLine(p_printingArea, 0.0F, dachZeilenHoehe)
 

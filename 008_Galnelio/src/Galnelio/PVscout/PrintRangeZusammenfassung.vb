@@ -434,6 +434,10 @@ Namespace Galnelio.PVscout
             Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
         End Function
 
+        Private Function doNewLine(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+            Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
         Private Function OffsetArea(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
             Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
         End Function
