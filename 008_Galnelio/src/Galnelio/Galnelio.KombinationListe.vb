@@ -1001,8 +1001,8 @@ Public Class KombinationListe
 
     End Function
 
-    Public Function KonvertToData(ByVal p_Neigung As Double, ByVal p_Ausrichtung As Double) As Kombination.DataList
-        Dim p_List As New Kombination.DataList
+    Public Function KonvertToData(ByVal p_Neigung As Double, ByVal p_Ausrichtung As Double) As Auslegung.Kombination.DataList
+        Dim p_List As New Auslegung.Kombination.DataList
         ' Reads roof ID 0, not position 0. If no roof has ID 0, the result is empty.
         If getKombinationen(0) IsNot Nothing Then
             For i As Integer = 0 To getKombinationen(0).Count - 1

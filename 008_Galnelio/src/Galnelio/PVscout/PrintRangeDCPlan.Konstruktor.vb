@@ -15,6 +15,36 @@ Namespace Galnelio.PVscout
             initFonts()
         End Sub
 
+        ''' <summary>True, wenn die Stufe fehlt oder keines ihrer Teile gelegt ist (Anzahl 0).</summary>
+        Private Function istLeer(ByVal p_stufe As Galnelio.Stufe.Stufe) As Boolean
+            Return p_stufe Is Nothing OrElse p_stufe.Anzahl <= 0
+        End Function
+
+        ''' <summary>True, wenn die Stufe Teile hat (das Gegenteil von istLeer).</summary>
+        Private Function hatElemente(ByVal p_stufe As Galnelio.Stufe.Stufe) As Boolean
+            Return Not istLeer(p_stufe)
+        End Function
+
+        ''' <summary>Ein neuer hellgrauer Pinsel, mit dem der Plan Flächen hinterlegt.</summary>
+        Private Function ErzeugeResource_Brush_Hellgrau() As Brush
+            Return New SolidBrush(Color.LightGray)
+        End Function
+
+        ''' <summary>Ein Modul des Plans: sein Rahmen, mit dem Stift der Leitungen gezeichnet.</summary>
+        Private Sub ZeichneModul(ByVal p_rahmen As RectangleF)
+            PrintEngine.doPrintRectangle(m_Druck_DCAnschlussplan_Pen, p_rahmen)
+        End Sub
+
+        ''' <summary>
+        ''' Das Zeichen einer Unterbrechung auf einer waagrechten Leitung: zwei schräge Striche der Höhe
+        ''' p_hoehe um den Punkt p_punkt, p_abstand voneinander entfernt.
+        ''' </summary>
+        Private Sub ZeichneUnterbrechung(ByVal p_punkt As PointF, ByVal p_hoehe As Single, ByVal p_abstand As Single)
+            For Each versatz As Single In New Single() {-p_abstand / 2, p_abstand / 2}
+                PrintEngine.doPrintLine(m_Druck_DCAnschlussplan_Pen, p_punkt.X + versatz - p_hoehe / 4, p_punkt.Y + p_hoehe / 2, p_punkt.X + versatz + p_hoehe / 4, p_punkt.Y - p_hoehe / 2)
+            Next
+        End Sub
+
     End Class
 
 End Namespace
