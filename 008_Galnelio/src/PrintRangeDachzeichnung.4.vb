@@ -435,7 +435,7 @@ Partial Public Class PrintRangeDachzeichnung
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arraySchienen, m_brushSchiene, m_penSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayGestell, m_brushSchiene, m_penSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayquerSchiene, m_brushQuerSchiene, m_penQuerSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
-                drucke_Dachzeichnung_Dachhakenpositionen(ptOffset, arrayDachhakenPunkte, arrayDachhakenGesetzt, 1.3F, CType(m_brushDachhakenpositionGesetzt, SolidBrush), CType(m_brushDachhakenpositionNichtGesetzt, SolidBrush), printingFactor)
+                drucke_Dachzeichnung_Dachhakenraster(ptOffset, arrayDachhakenPunkte, arrayDachhakenGesetzt, 1.3F, CType(m_brushDachhakenpositionGesetzt, SolidBrush), CType(m_brushDachhakenpositionNichtGesetzt, SolidBrush), printingFactor)
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayLattungKonter, m_brushQuerlattung, m_penQuerSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayQuerLattung, m_brushQuerlattung, m_penQuerSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)
                 drucke_Dachzeichnung_Items(ptOffset, ExportPointArray, arrayFirstBlechLinks, m_brushFirstBlechLiRe, m_penQuerSchieneRand, printingFactor, False, False, BemassungsArtenDachzeichnung.keineBemassung)

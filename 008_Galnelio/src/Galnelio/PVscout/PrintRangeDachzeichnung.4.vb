@@ -142,7 +142,7 @@ Partial Public Class PrintRangeDachzeichnung : Inherits Galnelio.Druck.PrintRang
 				pUrsprung.X = rectDachRaum.Left
 			End If
 
-			Me.zeichneDach(pUrsprung, p_faktor, gp, p_SolidBrushDach, p_PenDachRand, Nothing, False)
+			Me.drucke_Dachzeichnung_Objekt_Spezial(pUrsprung, p_faktor, gp, p_SolidBrushDach, p_PenDachRand, Nothing, False)
 		End If
 
 		If p_bemassungAussenbemassung Then

@@ -1,0 +1,92 @@
+Imports System.Drawing.Drawing2D
+
+Namespace Galnelio.PVscout
+
+Partial Public Class PrintRangeDachzeichnung
+
+    ''' <summary>
+    ''' Rechnet Punkte der Dachzeichnung (m, von links unten, y nach oben) an Ort und Stelle in
+    ''' Druckkoordinaten um: vom Ursprung p_startPT (links unten der Skizze) um p_faktor gestreckt,
+    ''' y nach unten.
+    ''' </summary>
+    Private Sub drucke_Dachzeichnung_convertPts(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_punkte() As PointF)
+        If p_punkte Is Nothing Then Return
+        For i As Integer = 0 To p_punkte.Length - 1
+            p_punkte(i) = New PointF(p_startPT.X + p_punkte(i).X * p_faktor, p_startPT.Y - p_punkte(i).Y * p_faktor)
+        Next
+    End Sub
+
+    ''' <summary>Wie die Punkte: der ganze Pfad in Druckkoordinaten, an Ort und Stelle.</summary>
+    Private Sub drucke_Dachzeichnung_convertPts(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As GraphicsPath)
+        If p_path Is Nothing OrElse p_path.PointCount = 0 Then Return
+        Using umrechnung As New Matrix(p_faktor, 0, 0, -p_faktor, p_startPT.X, p_startPT.Y)
+            p_path.Transform(umrechnung)
+        End Using
+    End Sub
+
+    ''' <summary>Ein Teil der Zeichnung in Druckkoordinaten (die Grundform der Überladungen, die es danach füllen und umranden).</summary>
+    Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_pathObjekt As GraphicsPath)
+        drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_pathObjekt)
+    End Sub
+
+    Private Sub drucke_RegionFill(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_brush As Brush, ByVal p_region As Region)
+        p_printEngine.FillRegion(p_brush, p_region)
+    End Sub
+
+    Private Sub drucke_PathFill(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_brush As Brush, ByVal p_path As GraphicsPath)
+        p_printEngine.FillPath(p_brush, p_path)
+    End Sub
+
+    Private Sub drucke_PathBorder(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_pen As Pen, ByVal p_path As GraphicsPath)
+        If p_pen Is Nothing Then Return
+        p_printEngine.DrawPath(p_pen, p_path)
+    End Sub
+
+    ''' <summary>Der Name eines Teils, in seiner Schrift und Farbe in den Bereich p_rect gesetzt.</summary>
+    Private Sub drucke_TextOnPath(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_text As String, ByVal p_font As Font, ByVal p_color As Color, ByVal p_rect As RectangleF, ByVal p_Alignment As Galnelio.Druck.PrintEngine.Alignment)
+        p_printEngine.doPrintText(p_text, p_font, New SolidBrush(p_color), p_rect, p_Alignment)
+    End Sub
+
+    ''' <summary>Merkt zu p_key den größten der Werte, die für ihn kommen.</summary>
+    Private Sub addMaxValueToReferenzCoordinate(ByVal p_hash As Hashtable, ByVal p_key As Single, ByVal p_wert As Single)
+        If p_hash.ContainsKey(p_key) Then
+            If p_wert > CSng(p_hash(p_key)) Then p_hash(p_key) = p_wert
+        Else
+            p_hash.Add(p_key, p_wert)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Zeichnet in jedes Teil (Modul) das Bild p_bild, auf die Grenzen des Teils gestreckt; mit
+    ''' p_checkSchnittmenge nur, soweit es auf dem Dach liegt.
+    ''' </summary>
+    Private Sub drucke_Dachzeichnung_ItemsMitBild(ByVal p_startPT As PointF, ByVal p_arrDachpunkte() As PointF, ByVal p_arrItempunkte() As GraphicsPath, ByVal p_bild As Image, ByVal p_faktor As Single, ByVal p_checkSchnittmenge As Boolean)
+        Dim dachpunkte() As PointF
+        Dim clipAlt As Region = Nothing
+
+        If p_arrItempunkte Is Nothing OrElse p_bild Is Nothing OrElse Me.Graphics Is Nothing Then Return
+
+        If p_checkSchnittmenge AndAlso p_arrDachpunkte IsNot Nothing AndAlso p_arrDachpunkte.Length >= 3 Then
+            dachpunkte = CType(p_arrDachpunkte.Clone(), PointF())
+            drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, dachpunkte)
+            clipAlt = Me.Graphics.Clip
+            Using dach As New GraphicsPath()
+                dach.AddPolygon(dachpunkte)
+                Me.Graphics.SetClip(dach, CombineMode.Intersect)
+            End Using
+        End If
+
+        For Each item As GraphicsPath In p_arrItempunkte
+            If item Is Nothing Then Continue For
+            Using pfad As GraphicsPath = CType(item.Clone(), GraphicsPath)
+                drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, pfad)
+                Me.Graphics.DrawImage(p_bild, pfad.GetBounds())
+            End Using
+        Next
+
+        If clipAlt IsNot Nothing Then Me.Graphics.Clip = clipAlt
+    End Sub
+
+End Class
+
+End Namespace
