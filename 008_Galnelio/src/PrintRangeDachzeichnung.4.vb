@@ -295,7 +295,7 @@ Partial Public Class PrintRangeDachzeichnung
                 End If
 
             Case DachSeite.Strangverschaltung
-                MyBase.drucke_Dachzeichnung_ItemsDerStrangverschaltung(ptOffset, ExportPointArray, arrayPVModule, listeStrangverschaltungsFarben, listeStrangverschaltungsString, printingFactor, False)
+                Me.drucke_Dachzeichnung_ItemsDerStrangverschaltung(ptOffset, ExportPointArray, arrayPVModule, listeStrangverschaltungsFarben, listeStrangverschaltungsString, printingFactor, False)
 
             Case DachSeite.BemasstAbsolutInnerhalb
                 If arrayModulFelder IsNot Nothing AndAlso arrayModulFelder.GetLength(0) > 0 Then
@@ -325,7 +325,7 @@ Partial Public Class PrintRangeDachzeichnung
                 ' The string colours go down first, and the hatched module areas are drawn over
                 ' them. Connections come next and cables last; they are drawn with the same colour
                 ' and differ only in the final flag.
-                MyBase.drucke_Dachzeichnung_ItemsDerStrangverschaltung(ptOffset, ExportPointArray, arrayPVModule, listeStrangverschaltungsFarben, listeStrangverschaltungsString, printingFactor, False)
+                Me.drucke_Dachzeichnung_ItemsDerStrangverschaltung(ptOffset, ExportPointArray, arrayPVModule, listeStrangverschaltungsFarben, listeStrangverschaltungsString, printingFactor, False)
                 ' The pen is cloned so that turning it black does not change the shared
                 ' m_penModulRand used on other pages.
                 myPenAusrichtung = CType(m_penModulRand.Clone(), Pen)

@@ -1,5 +1,3 @@
-Imports System.Drawing.Drawing2D
-
 Namespace Galnelio.PVscout
 
 Partial Public Class PrintRangeDachzeichnung
@@ -17,15 +15,15 @@ Partial Public Class PrintRangeDachzeichnung
     End Sub
 
     ''' <summary>Wie die Punkte: der ganze Pfad in Druckkoordinaten, an Ort und Stelle.</summary>
-    Private Sub drucke_Dachzeichnung_convertPts(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As GraphicsPath)
+    Private Sub drucke_Dachzeichnung_convertPts(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As Drawing2D.GraphicsPath)
         If p_path Is Nothing OrElse p_path.PointCount = 0 Then Return
-        Using umrechnung As New Matrix(p_faktor, 0, 0, -p_faktor, p_startPT.X, p_startPT.Y)
+        Using umrechnung As New Drawing2D.Matrix(p_faktor, 0, 0, -p_faktor, p_startPT.X, p_startPT.Y)
             p_path.Transform(umrechnung)
         End Using
     End Sub
 
     ''' <summary>Ein Teil der Zeichnung in Druckkoordinaten (die Grundform der Überladungen, die es danach füllen und umranden).</summary>
-    Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_pathObjekt As GraphicsPath)
+    Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_pathObjekt As Drawing2D.GraphicsPath)
         drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_pathObjekt)
     End Sub
 
@@ -33,11 +31,11 @@ Partial Public Class PrintRangeDachzeichnung
         p_printEngine.FillRegion(p_brush, p_region)
     End Sub
 
-    Private Sub drucke_PathFill(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_brush As Brush, ByVal p_path As GraphicsPath)
+    Private Sub drucke_PathFill(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_brush As Brush, ByVal p_path As Drawing2D.GraphicsPath)
         p_printEngine.FillPath(p_brush, p_path)
     End Sub
 
-    Private Sub drucke_PathBorder(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_pen As Pen, ByVal p_path As GraphicsPath)
+    Private Sub drucke_PathBorder(ByVal p_printEngine As Galnelio.Druck.PrintEngine, ByVal p_pen As Pen, ByVal p_path As Drawing2D.GraphicsPath)
         If p_pen Is Nothing Then Return
         p_printEngine.DrawPath(p_pen, p_path)
     End Sub
@@ -60,7 +58,7 @@ Partial Public Class PrintRangeDachzeichnung
     ''' Zeichnet in jedes Teil (Modul) das Bild p_bild, auf die Grenzen des Teils gestreckt; mit
     ''' p_checkSchnittmenge nur, soweit es auf dem Dach liegt.
     ''' </summary>
-    Private Sub drucke_Dachzeichnung_ItemsMitBild(ByVal p_startPT As PointF, ByVal p_arrDachpunkte() As PointF, ByVal p_arrItempunkte() As GraphicsPath, ByVal p_bild As Image, ByVal p_faktor As Single, ByVal p_checkSchnittmenge As Boolean)
+    Private Sub drucke_Dachzeichnung_ItemsMitBild(ByVal p_startPT As PointF, ByVal p_arrDachpunkte() As PointF, ByVal p_arrItempunkte() As Drawing2D.GraphicsPath, ByVal p_bild As Image, ByVal p_faktor As Single, ByVal p_checkSchnittmenge As Boolean)
         Dim dachpunkte() As PointF
         Dim clipAlt As Region = Nothing
 
@@ -70,21 +68,61 @@ Partial Public Class PrintRangeDachzeichnung
             dachpunkte = CType(p_arrDachpunkte.Clone(), PointF())
             drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, dachpunkte)
             clipAlt = Me.Graphics.Clip
-            Using dach As New GraphicsPath()
+            Using dach As New Drawing2D.GraphicsPath()
                 dach.AddPolygon(dachpunkte)
-                Me.Graphics.SetClip(dach, CombineMode.Intersect)
+                Me.Graphics.SetClip(dach, Drawing2D.CombineMode.Intersect)
             End Using
         End If
 
-        For Each item As GraphicsPath In p_arrItempunkte
+        For Each item As Drawing2D.GraphicsPath In p_arrItempunkte
             If item Is Nothing Then Continue For
-            Using pfad As GraphicsPath = CType(item.Clone(), GraphicsPath)
+            Using pfad As Drawing2D.GraphicsPath = CType(item.Clone(), Drawing2D.GraphicsPath)
                 drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, pfad)
                 Me.Graphics.DrawImage(p_bild, pfad.GetBounds())
             End Using
         Next
 
         If clipAlt IsNot Nothing Then Me.Graphics.Clip = clipAlt
+    End Sub
+
+    ''' <summary>
+    ''' Die Teile mit ihren Namen und Bildern (die Störobjekte): wie drucke_Dachzeichnung_Items, die
+    ''' benannten Teile mit ihrem Namen in der Grundlage der Beschriftung.
+    ''' </summary>
+    Private Sub drucke_Dachzeichnung_Items(ByVal p_startPT As PointF _
+                                           , ByVal p_arrDachpunkte() As PointF _
+                                           , ByVal p_arrItempunkte() As Drawing2D.GraphicsPath _
+                                           , ByVal p_arrItemNamen As List(Of String) _
+                                           , ByVal p_arrItemBild As List(Of Image) _
+                                           , ByVal p_SolidBrushItemFill As Brush _
+                                           , ByVal p_PenItemBorder As Pen _
+                                           , ByVal p_faktor As Single _
+                                           , ByVal p_checkSchnittmenge As Boolean _
+                                           , ByVal p_Bemassung As Boolean _
+                                           , Optional ByVal p_BemassungsArt As BemassungsArtenDachzeichnung = Nothing)
+        Dim positionen As List(Of Galnelio.Dachzeichnung.enumDisturbObjektType) = Nothing
+
+        If p_arrItempunkte Is Nothing Then Return
+        If p_arrItemNamen IsNot Nothing Then
+            positionen = New List(Of Galnelio.Dachzeichnung.enumDisturbObjektType)(New Galnelio.Dachzeichnung.enumDisturbObjektType(p_arrItemNamen.Count - 1) {})
+        End If
+        drucke_Dachzeichnung_Items_Spezial(p_startPT, p_arrDachpunkte, p_arrItempunkte, p_arrItemNamen, positionen, p_arrItemBild, p_SolidBrushItemFill, p_PenItemBorder, p_faktor, p_checkSchnittmenge, p_Bemassung, p_BemassungsArt)
+    End Sub
+
+    ''' <summary>
+    ''' Die Module in den Farben ihrer Stränge, mit ihren Bezeichnungen: die Farbe und die
+    ''' Bezeichnung am Index i gehören zum Modul i (wie getStrangverschaltungStrangFarben und
+    ''' getStrangverschaltungModulbezeichnungen sie liefern).
+    ''' </summary>
+    Private Sub drucke_Dachzeichnung_ItemsDerStrangverschaltung(ByVal p_startPT As PointF, ByVal p_arrDachpunkte As PointF(), ByVal p_arrItempunkte As Drawing2D.GraphicsPath(), ByVal p_Farben As List(Of Color), ByVal p_Bezeichnungen As List(Of String), ByVal p_faktor As Single, ByVal p_checkSchnittmenge As Boolean)
+        Dim bezeichnung As String
+
+        If p_arrItempunkte Is Nothing OrElse p_Farben Is Nothing Then Return
+        For i As Integer = 0 To Math.Min(p_arrItempunkte.Length, p_Farben.Count) - 1
+            bezeichnung = String.Empty
+            If p_Bezeichnungen IsNot Nothing AndAlso i < p_Bezeichnungen.Count Then bezeichnung = p_Bezeichnungen(i)
+            drucke_Dachzeichnung_ItemsDerStrangverschaltung(p_startPT, p_arrDachpunkte, New Drawing2D.GraphicsPath() {p_arrItempunkte(i)}, p_Farben(i), p_faktor, p_checkSchnittmenge, bezeichnung, False)
+        Next
     End Sub
 
 End Class

@@ -1,5 +1,3 @@
-Imports System.Drawing.Drawing2D
-
 Namespace Galnelio.PVscout
 
     ''' <summary>
@@ -12,13 +10,13 @@ Namespace Galnelio.PVscout
         End Sub
 
         ''' <summary>Legt das Dachpolygon p_arrDachpunkte als Figur in den (leeren) Pfad p_path.</summary>
-        Friend Shared Sub clipPathOnRegion(ByVal p_path As GraphicsPath, ByVal p_arrDachpunkte() As PointF)
+        Friend Shared Sub clipPathOnRegion(ByVal p_path As Drawing2D.GraphicsPath, ByVal p_arrDachpunkte() As PointF)
             If p_path Is Nothing OrElse p_arrDachpunkte Is Nothing OrElse p_arrDachpunkte.Length < 3 Then Return
             p_path.AddPolygon(p_arrDachpunkte)
         End Sub
 
         ''' <summary>Beschneidet die Region p_region auf die Fläche des Pfads p_path (ihre Schnittmenge).</summary>
-        Friend Shared Sub clipPathOnRect(ByVal p_region As Region, ByVal p_path As GraphicsPath)
+        Friend Shared Sub clipPathOnRect(ByVal p_region As Region, ByVal p_path As Drawing2D.GraphicsPath)
             If p_region Is Nothing OrElse p_path Is Nothing Then Return
             p_region.Intersect(p_path)
         End Sub
