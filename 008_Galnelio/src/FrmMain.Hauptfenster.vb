@@ -400,6 +400,11 @@ Partial Public Class FrmMain
         Me.aktualisiereStatusleiste()
     End Sub
 
+    ''' <summary>Zeigt die Seite (Maske) p_name im Inhaltsbereich, wie ShowUserCtrl.</summary>
+    Public Sub zeigeSeite(ByVal p_name As String, ByVal p_VonHistory As Boolean)
+        Me.ShowUserCtrl(p_name, p_VonHistory)
+    End Sub
+
     ''' <summary>Zeigt die Maske p_ctrlName in p_frame (dem Inhaltsbereich eines Registers).</summary>
     Public Sub AddRegisterWindowCtrl(ByVal p_frame As Control, ByVal p_ctrlName As String)
         Dim frame As UserMainFrame = TryCast(p_frame, UserMainFrame)
