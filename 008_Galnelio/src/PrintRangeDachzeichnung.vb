@@ -74,7 +74,7 @@ Partial Public Class PrintRangeDachzeichnung
         If (m_SeiteInfoBloeckeDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(12), SeitenAnzahl_InfoBloecke)
             infoBloeckeOpt = True
-            If (druckeInfoBloecke(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, infoBloeckeOpt), False, False, m_DDZ), m_DDZ)) Then
+            If (drucke_InfoBloecke(printEngine.doPrintFrame(True, False, getSeitenTitel(printEngine.getText(""), m_DDZ, infoBloeckeOpt), False, False, m_DDZ), m_DDZ)) Then
                 m_SeiteInfoBloeckeDrucken = False
                 ' The block index goes back to 0 only after the last info block page, so it keeps
                 ' its position across calls while pages remain.
@@ -121,11 +121,11 @@ Partial Public Class PrintRangeDachzeichnung
             Return True
         End If
 
-        ' The cover sheet is drawn straight onto printEngine.getPage() without doPrintFrame, so it
+        ' The cover sheet is drawn straight onto printEngine.PrintingArea without doPrintFrame, so it
         ' gets no title frame.
         If (m_SeiteStrangverschaltungDeckblattDrucken) Then
             printEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(4), SeitenAnzahl_StrangverschaltungDeckblatt)
-            If (druckeStrangverschaltungDeckblatt(printEngine.getPage(), m_DDZ)) Then
+            If (drucke_StrangverschaltungDeckblatt(printEngine.PrintingArea, m_DDZ)) Then
                 m_SeiteStrangverschaltungDeckblattDrucken = False
                 printEngine.setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(4), SeitenAnzahl_StrangverschaltungDeckblatt, m_SeiteStrangverschaltungDeckblattDrucken)
             End If

@@ -137,9 +137,9 @@ Namespace Galnelio.PVscout
                     DirectCast(Engine, PrintEngine).setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(Galnelio.PrintEngine.Seiten.Auslegung), SeitenAnzahl_SeiteAuslegung)
                 End If
 
-                ' The flag stays set until printSeiteAuslegung reports its last page, so print()
+                ' The flag stays set until druckeAuslegung reports its last page, so print()
                 ' keeps returning here on later calls.
-                If (printSeiteAuslegung(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
+                If (druckeAuslegung(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
                     ' Cleared before the call below, so the engine receives False. Otherwise the
                     ' finished section would be reported as still printing.
                     m_SeiteAuslegung = False
@@ -160,8 +160,8 @@ Namespace Galnelio.PVscout
                 End If
 
                 ' Same scheme as the design pages. The flag clears only when
-                ' printSeiteKabelStrecken returns True.
-                If (printSeiteKabelStrecken(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
+                ' druckeKabelStrecken returns True.
+                If (druckeKabelStrecken(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
                     m_SeiteKabelStrecken = False
                     DirectCast(Engine, PrintEngine).setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(Galnelio.PrintEngine.Seiten.Auslegung), SeitenAnzahl_SeiteKabelStrecken, m_SeiteKabelStrecken)
                 End If

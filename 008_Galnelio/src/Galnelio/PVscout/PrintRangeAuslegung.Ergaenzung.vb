@@ -9,5 +9,13 @@ Partial Public Class PrintRangeAuslegung
         Return p_anteil * Me.m_AuslegungSchaltbildWidth
     End Function
 
+    ''' <summary>
+    ''' Der Titel einer Seite der Auslegung: die Hauptüberschrift, wie die Druckmaschine sie für die
+    ''' Seite setzt (auf der ersten Seite des Bereichs oder mit p_immer die volle).
+    ''' </summary>
+    Private Function getSeitenTitel(ByVal p_Titel As String, ByVal p_immer As Boolean) As String
+        Return Galnelio.PVscout.PrintEngine.getHauptUeberschriftBySeite(p_Titel, p_immer OrElse PrintEngine.isCurrentPageFirstPageInRage())
+    End Function
+
 End Class
 End Namespace
