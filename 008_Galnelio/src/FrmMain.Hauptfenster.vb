@@ -400,6 +400,12 @@ Partial Public Class FrmMain
         Me.aktualisiereStatusleiste()
     End Sub
 
+    ''' <summary>Der Name des aktiven Kind-Steuerelements von p_form (leer, wenn keines aktiv ist).</summary>
+    Private Shared Function NameOfActiveChild(ByVal p_form As Form) As String
+        If p_form Is Nothing OrElse p_form.ActiveControl Is Nothing Then Return String.Empty
+        Return p_form.ActiveControl.Name
+    End Function
+
     ''' <summary>Zeigt die Seite (Maske) p_name im Inhaltsbereich, wie ShowUserCtrl.</summary>
     Public Sub zeigeSeite(ByVal p_name As String, ByVal p_VonHistory As Boolean)
         Me.ShowUserCtrl(p_name, p_VonHistory)

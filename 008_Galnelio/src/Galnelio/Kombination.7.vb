@@ -17,9 +17,9 @@ Namespace Galnelio
             End Set
         End Property
 
-        Public ReadOnly Property AnzahlStraenge() As Integer
+        Public ReadOnly Property AnzahlStraenge() As Integer Implements IData.AnzahlStraenge
             Get
-                Return Me.calcAnzahlStraenge()
+                Return Me.getAnzahlStraenge()
             End Get
         End Property
 
@@ -54,7 +54,7 @@ Namespace Galnelio
 
             ' Precondition: g_projekt.AnzahlStraenge must not be zero, or the Decimal division
             ' throws. For example, 5000 W module power, 4000 VA AC and 1 string gives 125 percent.
-            Return Me.PpvStc_W / pacmax * 100 / g_projekt.AnzahlStraenge
+            Return Me.calcGesamtPVLeistung_W() / pacmax * 100 / g_projekt.AnzahlStraenge
         End Function
 
         Private Shared Function HatWechselrichter(ByVal ver As Verschaltung) As Boolean
