@@ -36,7 +36,7 @@ Namespace Galnelio.PVscout
         Dim m_aktuelleSeiteWegenDenKabelStrecken As Integer = 0
         Dim m_wieVieleSeiteWegenDenKabelStrecken As Integer = 0
 
-        Dim m_arrVerschaltungen As List(Of Verschaltung)
+        Dim m_arrVerschaltungen As List(Of Auslegung.Verschaltung)
         Dim m_arrVerschaltungenWieOft As List(Of Integer)
         Dim m_AuslegungID As Integer
         Dim m_AuslegungenProBlatt As Integer ' Wie viele unterschiedliche Gruppen befinden sich auf einem Blatt
@@ -137,9 +137,9 @@ Namespace Galnelio.PVscout
                     DirectCast(Engine, PrintEngine).setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(Galnelio.PrintEngine.Seiten.Auslegung), SeitenAnzahl_SeiteAuslegung)
                 End If
 
-                ' The flag stays set until printSeiteAuslegung reports its last page, so print()
+                ' The flag stays set until druckeAuslegung reports its last page, so print()
                 ' keeps returning here on later calls.
-                If (printSeiteAuslegung(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
+                If (druckeAuslegung(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
                     ' Cleared before the call below, so the engine receives False. Otherwise the
                     ' finished section would be reported as still printing.
                     m_SeiteAuslegung = False
@@ -160,8 +160,8 @@ Namespace Galnelio.PVscout
                 End If
 
                 ' Same scheme as the design pages. The flag clears only when
-                ' printSeiteKabelStrecken returns True.
-                If (printSeiteKabelStrecken(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
+                ' druckeKabelStrecken returns True.
+                If (druckeKabelStrecken(DirectCast(Engine, PrintEngine).doPrintFrame(True, False, getSeitenTitel("", DirectCast(Engine, PrintEngine).MultiSeitenModus), False, False, Nothing))) Then
                     m_SeiteKabelStrecken = False
                     DirectCast(Engine, PrintEngine).setMultiSeitenDrucken(Galnelio.PrintEngine.dictAnzahlen(Galnelio.PrintEngine.Seiten.Auslegung), SeitenAnzahl_SeiteKabelStrecken, m_SeiteKabelStrecken)
                 End If
@@ -258,9 +258,9 @@ Namespace Galnelio.PVscout
 
         Public Sub initFonts()
 
-            m_fontsKey = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Bold)
-            m_fontsValue = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
-            m_fontsUnit = New Font(Style.Font.Allgemein.DefaultFontFamilyName(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
+            m_fontsKey = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Bold)
+            m_fontsValue = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
+            m_fontsUnit = New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Regular)
 
         End Sub
 
