@@ -27,8 +27,8 @@ Partial Public Class UserAuslegungItem
         Dim p As Object
         Dim Breite, Hoehe, YMitte As Integer
 
-        Breite = Me.Width
-        Hoehe = Me.Height
+        Breite = picStufe4.Width
+        Hoehe = picStufe4.Height
 
         '. Ausgangspunkt ist die Mitte des Symbols.
         YMitte = CInt(Hoehe / 2)
@@ -39,7 +39,7 @@ Partial Public Class UserAuslegungItem
         Breite = Breite - 1
         Dim gr As Graphics = Graphics.FromImage(img)
 
-        gr.Clear(Me.BackColor)
+        gr.Clear(picStufe4.BackColor)
         gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
         m_Stufe4Komponente = p_Abzweigung
@@ -76,7 +76,7 @@ Partial Public Class UserAuslegungItem
 
         End If
 
-        Me.BackgroundImage = img
+        picStufe4.BackgroundImage = img
 
     End Sub
 
@@ -86,8 +86,8 @@ Partial Public Class UserAuslegungItem
         Dim p As Object
         Dim Breite, Hoehe, XMitte, YMitte As Integer
 
-        Breite = Me.Width - 1
-        Hoehe = Me.Height
+        Breite = picStufe45.Width - 1
+        Hoehe = picStufe45.Height
 
         XMitte = CInt(Breite / 2)
         ' CInt rounds halves to even, so height 25 gives 12 and height 27 gives 14.
@@ -96,7 +96,7 @@ Partial Public Class UserAuslegungItem
         Dim img As New Bitmap(Breite, Hoehe)
         Dim gr As Graphics = Graphics.FromImage(img)
 
-        gr.Clear(Me.BackColor)
+        gr.Clear(picStufe45.BackColor)
         gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
         m_Stufe45ZweiLeitungen = p_AnzahlDerLeitungen
@@ -114,7 +114,7 @@ Partial Public Class UserAuslegungItem
 
         End If
 
-        Me.BackgroundImage = img
+        picStufe45.BackgroundImage = img
 
 
     End Sub

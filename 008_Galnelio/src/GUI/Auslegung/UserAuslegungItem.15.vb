@@ -61,15 +61,15 @@ Partial Public Class UserAuslegungItem
     Private Sub openVerkabelungWR_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         If TypeOf sender Is PictureBox Then
             Me.Cursor = Cursors.Hand
-            ChangeBackColorWR(m_ColorHighlighting)
+            zeichneStufe0(m_ColorHighlighting)
             CreateBorderFromControl(lblBezeichnungWR.Parent)
             ' The old tooltip is removed before a new one is created, so repeated hovering does
             ' not stack tooltips.
             RemoveToolTip(m_tt0)
-            CreateToolTip(m_tt0, lblBezeichnungWR, getToolTippText(CType(m_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter)))
+            setToolTip(m_tt0, lblBezeichnungWR, getWRToolTippText(CType(m_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter)))
         Else
             Try
-                ChangeBackColorWR(m_ColorHighlighting)
+                zeichneStufe0(m_ColorHighlighting)
                 CreateBorderFromControl(lblBezeichnungWR.Parent)
                 ' Focus is only requested when the parent does not already have it.
                 If Not Me.Parent.Focused Then
@@ -78,7 +78,7 @@ Partial Public Class UserAuslegungItem
                 ' The previous resetRegion is ended first, so only one reset is pending at a time,
                 ' whichever section was entered last.
                 If Not m_reset Is Nothing Then
-                    m_reset.beenden()
+                    m_reset.now()
                 End If
                 ' The reset gets this section's MouseLeave handler, so leaving this section
                 ' restores this section's colour.
@@ -98,7 +98,7 @@ Partial Public Class UserAuslegungItem
         ' This restores the cursor and the normal colour. It does not change the border or the
         ' tooltip.
         Me.Cursor = Cursors.Default
-        ChangeBackColorWR(m_Color)
+        zeichneStufe0(m_Color)
     End Sub
 
 #End Region
@@ -140,7 +140,7 @@ Partial Public Class UserAuslegungItem
     Private Sub openVerkabelungPV_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         If TypeOf sender Is PictureBox Then
             Me.Cursor = Cursors.Hand
-            ChangeBackColorPV(m_ColorHighlighting)
+            zeichneStufe5(m_ColorHighlighting)
             CreateBorderFromControl(lblModulanzahl.Parent)
             RemoveToolTip(m_tt5)
 
@@ -172,16 +172,16 @@ Partial Public Class UserAuslegungItem
                 End If
             Next
 
-            CreateToolTip(m_tt5, lblModulanzahl, getPVToolTippText(htIDs, toolListe))
+            setToolTip(m_tt5, lblModulanzahl, getPVToolTippText(htIDs, toolListe))
         Else
             Try
-                ChangeBackColorPV(m_ColorHighlighting)
+                zeichneStufe5(m_ColorHighlighting)
                 CreateBorderFromControl(lblModulanzahl.Parent)
                 If Not Me.Parent.Focused Then
                     Me.Parent.Focus()
                 End If
                 If Not m_reset Is Nothing Then
-                    m_reset.beenden()
+                    m_reset.now()
                 End If
                 m_reset = New resetRegion(sender, e, AddressOf openVerkabelungPV_MouseLeave)
             Catch ex As Exception
@@ -196,7 +196,7 @@ Partial Public Class UserAuslegungItem
     ''' </summary>
     Private Sub openVerkabelungPV_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.Default
-        ChangeBackColorPV(m_Color)
+        zeichneStufe5(m_Color)
     End Sub
 #End Region
 
@@ -238,19 +238,19 @@ Partial Public Class UserAuslegungItem
             Me.Cursor = Cursors.Hand
             ' The stage-1 flag is passed along with the colour, so the DC section is coloured
             ' according to that flag.
-            ChangeBackColorDC(m_Stufe1Komponente, m_ColorHighlighting)
+            zeichneStufe1(m_Stufe1Komponente, m_ColorHighlighting)
             CreateBorderFromControl(lblBezeichnungDC.Parent)
             RemoveToolTip(m_tt1)
-            CreateToolTip(m_tt1, lblBezeichnungDC, getToolTippText(CType(m_Verschaltung.Freischalter.Element, Freischalter)))
+            setToolTip(m_tt1, lblBezeichnungDC, getDCFToolTippText(CType(m_Verschaltung.Freischalter.Element, Freischalter)))
         Else
             Try
-                ChangeBackColorDC(m_Stufe1Komponente, m_ColorHighlighting)
+                zeichneStufe1(m_Stufe1Komponente, m_ColorHighlighting)
                 CreateBorderFromControl(lblBezeichnungDC.Parent)
                 If Not Me.Parent.Focused Then
                     Me.Parent.Focus()
                 End If
                 If Not m_reset Is Nothing Then
-                    m_reset.beenden()
+                    m_reset.now()
                 End If
                 m_reset = New resetRegion(sender, e, AddressOf openVerkabelungDCTrennschalter_MouseLeave)
             Catch ex As Exception
@@ -265,7 +265,7 @@ Partial Public Class UserAuslegungItem
     ''' </summary>
     Private Sub openVerkabelungDCTrennschalter_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.Default
-        ChangeBackColorDC(m_Stufe1Komponente, m_Color)
+        zeichneStufe1(m_Stufe1Komponente, m_Color)
     End Sub
 
 #End Region
@@ -280,10 +280,10 @@ Partial Public Class UserAuslegungItem
         ' MVAShowDialog.
         If TypeOf sender Is PictureBox Then
             If TryCast(e, MouseEventArgs).Button = Windows.Forms.MouseButtons.Left Then
-                MVAShowDialog(sender, e)
+                showDialogMV1(sender, e)
             End If
         Else
-            MVAShowDialog(sender, e)
+            showDialogMV1(sender, e)
         End If
 
         RaiseEvent scrolleNachOben(sender)

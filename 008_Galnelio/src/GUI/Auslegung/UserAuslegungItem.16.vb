@@ -32,15 +32,15 @@ Partial Public Class UserAuslegungItem
         ' highlights the stage and relies on the reset timer to clear it.
         If TypeOf sender Is Galnelio.Controls.PictureBox Then
             Me.Cursor = Cursors.Hand
-            Color(Me.m_Stufe2Komponente, m_ColorHighlighting)
+            setzeFarbeBild2(Me.m_Stufe2Komponente, m_ColorHighlighting)
             Me.Invalidate(Me.picStufe2.Bounds)
             RemoveToolTip(m_tt2)
             ' The old tooltip is removed first so that repeated hovers do not stack tooltips on
             ' the same picture box.
-            ToolTipAdd(m_tt2, Me.picStufe2, ToolTipText(DirectCast(m_Verschaltung.MV1.Artikel, Modulverteiler)))
+            setToolTip(m_tt2, Me.picStufe2, getMVToolTippText(DirectCast(m_Verschaltung.MV1.Artikel, Modulverteiler)))
         Else
             Try
-                Color(Me.m_Stufe2Komponente, m_ColorHighlighting)
+                setzeFarbeBild2(Me.m_Stufe2Komponente, m_ColorHighlighting)
                 Me.Invalidate(Me.picStufe2.Bounds)
                 If Not Me.tmrReset.Enabled Then
                     Me.tmrReset.Start()
@@ -48,7 +48,7 @@ Partial Public Class UserAuslegungItem
                 ' Only one pending reset is held at a time. The earlier one is reset before it is
                 ' replaced.
                 If Not m_reset Is Nothing Then
-                    m_reset.Reset()
+                    m_reset.now()
                 End If
                 ' MouseLeave is passed in as the routine that draws the stage normally again once
                 ' the region is reset.
@@ -68,7 +68,7 @@ Partial Public Class UserAuslegungItem
     ''' </summary>
     Private Sub openVerkabelungMV1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         Me.Cursor = Cursors.Default
-        Color(Me.m_Stufe2Komponente, m_Color)
+        setzeFarbeBild2(Me.m_Stufe2Komponente, m_Color)
     End Sub
 
     Private Sub openVerkabelungMV2_click(ByVal sender As Object, ByVal e As EventArgs)
@@ -98,19 +98,19 @@ Partial Public Class UserAuslegungItem
             Me.Cursor = Cursors.Hand
             ' MV2 is drawn in stage 3 and the Y-connector in stage 4. Each has its own tooltip
             ' field.
-            Color(Me.m_Stufe3Komponente, m_ColorHighlighting)
+            setzeFarbeBild3(Me.m_Stufe3Komponente, m_ColorHighlighting)
             Me.Invalidate(Me.picStufe3.Bounds)
             RemoveToolTip(m_tt3)
-            ToolTipAdd(m_tt3, Me.picStufe3, ToolTipText(DirectCast(m_Verschaltung.MV2.Artikel, Modulverteiler)))
+            setToolTip(m_tt3, Me.picStufe3, getMVToolTippText(DirectCast(m_Verschaltung.MV2.Artikel, Modulverteiler)))
         Else
             Try
-                Color(Me.m_Stufe3Komponente, m_ColorHighlighting)
+                setzeFarbeBild3(Me.m_Stufe3Komponente, m_ColorHighlighting)
                 Me.Invalidate(Me.picStufe3.Bounds)
                 If Not Me.tmrReset.Enabled Then
                     Me.tmrReset.Start()
                 End If
                 If Not m_reset Is Nothing Then
-                    m_reset.Reset()
+                    m_reset.now()
                 End If
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungMV2_MouseLeave))
             Catch ex As Exception
@@ -124,7 +124,7 @@ Partial Public Class UserAuslegungItem
     End Sub
     Private Sub openVerkabelungMV2_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         Me.Cursor = Cursors.Default
-        Color(Me.m_Stufe3Komponente, m_Color)
+        setzeFarbeBild3(Me.m_Stufe3Komponente, m_Color)
     End Sub
 
     Private Sub openVerkabelungYStecker_click(ByVal sender As Object, ByVal e As EventArgs)
@@ -149,19 +149,19 @@ Partial Public Class UserAuslegungItem
     Private Sub openVerkabelungYStecker_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf sender Is Galnelio.Controls.PictureBox Then
             Me.Cursor = Cursors.Hand
-            Color(Me.m_Stufe4Komponente, m_ColorHighlighting)
+            setzeFarbeBild4(Me.m_Stufe4Komponente, m_ColorHighlighting)
             Me.Invalidate(Me.picStufe4.Bounds)
             RemoveToolTip(m_tt4)
-            ToolTipAdd(m_tt4, Me.picStufe4, ToolTipText(m_Verschaltung.YStecker))
+            setToolTip(m_tt4, Me.picStufe4, getYSTToolTippText(m_Verschaltung.YStecker))
         Else
             Try
-                Color(Me.m_Stufe4Komponente, m_ColorHighlighting)
+                setzeFarbeBild4(Me.m_Stufe4Komponente, m_ColorHighlighting)
                 Me.Invalidate(Me.picStufe4.Bounds)
                 If Not Me.tmrReset.Enabled Then
                     Me.tmrReset.Start()
                 End If
                 If Not m_reset Is Nothing Then
-                    m_reset.Reset()
+                    m_reset.now()
                 End If
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungYStecker_MouseLeave))
             Catch ex As Exception
@@ -175,7 +175,7 @@ Partial Public Class UserAuslegungItem
     End Sub
     Private Sub openVerkabelungYStecker_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         Me.Cursor = Cursors.Default
-        Color(Me.m_Stufe4Komponente, m_Color)
+        setzeFarbeBild4(Me.m_Stufe4Komponente, m_Color)
 
     End Sub
 

@@ -5,7 +5,7 @@ Imports Galnelio.Auslegung.Stufe
 
 Namespace GUI.Auslegung
 Partial Public Class UserAuslegungItem
-    Inherits UserControl
+    Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
     ''' Holds a redraw callback with its sender and event data so it can run later.

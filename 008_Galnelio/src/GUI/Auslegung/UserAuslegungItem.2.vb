@@ -20,7 +20,7 @@ Partial Public Class UserAuslegungItem
     ''' Runs after the loop ends, also when DoWork threw, so the region is reset in every case.
     ''' </summary>
     Private Sub backgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles m_backgroundWorker.RunWorkerCompleted
-        m_reset.Invoke()
+        m_reset.now()
     End Sub
 
     ''' <summary>

@@ -35,8 +35,8 @@ Partial Public Class UserAuslegungItem
             ' Only direct child picture boxes get the menu; unsetVerschaltung removes it from the
             ' same set.
             For Each ctrl As Control In Me.Controls
-                If TypeOf ctrl Is PictureBox Then
-                    With DirectCast(ctrl, PictureBox)
+                If TypeOf ctrl Is Windows.Forms.PictureBox Then
+                    With DirectCast(ctrl, Windows.Forms.PictureBox)
                         .ContextMenu = Me.m_menuItems
                         .Cursor = Cursors.Hand
                     End With
@@ -51,8 +51,8 @@ Partial Public Class UserAuslegungItem
         m_Verschaltung = Nothing
         m_AnzahlVerschaltung = 0
         For Each ctrl As Control In Me.Controls
-            If TypeOf ctrl Is PictureBox Then
-                With DirectCast(ctrl, PictureBox)
+            If TypeOf ctrl Is Windows.Forms.PictureBox Then
+                With DirectCast(ctrl, Windows.Forms.PictureBox)
                     .ContextMenu = Nothing
                 End With
             End If
@@ -66,7 +66,7 @@ Partial Public Class UserAuslegungItem
             Me.m_AnzahlVerschaltung = p_anzahlVerschaltung
 
             lblAnzahlVerschaltungen.Text = NUMBERFORMAT.FormatString(p_anzahlVerschaltung)
-            Me.ucl_titel.Titel = p_str
+            Me.LblItem22_Spalte.Text = p_str
 
             m_verschaltungsNummer = p_VerschaltungsNummer
             m_KombinationNummer = p_numKombination
@@ -135,7 +135,7 @@ Partial Public Class UserAuslegungItem
             With Me
                 .m_AnzahlVerschaltung = p_anzahlVerschaltung
 
-                .ucl_titel.Titel = p_str
+                .LblItem22_Spalte.Text = p_str
 
                 .m_verschaltungsNummer = p_VerschaltungsNummer
                 ' -1 marks a title set from a wiring passed in directly rather than from a
@@ -173,7 +173,7 @@ Partial Public Class UserAuslegungItem
 
     Public Sub resetTitle()
         With Me
-            .ucl_titel.Titel = String.Empty
+            .LblItem22_Spalte.Text = String.Empty
             .lblTitle.Text = String.Empty
         End With
     End Sub

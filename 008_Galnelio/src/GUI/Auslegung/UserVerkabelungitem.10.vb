@@ -55,7 +55,7 @@ Namespace GUI.Auslegung
                     setzeFarbeLinie45(False, m_ColorHighlighting)
                     ' Focus is moved to the parent only when it does not already have it.
                     If Not Me.Parent.Focused Then Me.Parent.Focus()
-                    If m_reset IsNot Nothing Then m_reset.reset()
+                    If m_reset IsNot Nothing Then m_reset.now()
                     ' Passing the leave handler lets resetRegion restore the normal colours for
                     ' this non-control sender. The previous region's reset runs first, so its
                     ' highlight is undone before this one is tracked.
@@ -147,7 +147,7 @@ Namespace GUI.Auslegung
                     setzeFarbeLinie34ZumYStecker(m_ColorHighlighting)
                     drawBorder(Linie34.Name, Linie01.Name)
                     If Not Me.Parent.Focused Then Me.Parent.Focus()
-                    If m_reset IsNot Nothing Then m_reset.reset()
+                    If m_reset IsNot Nothing Then m_reset.now()
                     ' As in the DCF section, the earlier region is reset first and then this
                     ' section's leave handler is handed over as the restore callback.
                     m_reset = New resetRegion(sender, e, AddressOf openVerkabelungWRbisYStecker_MouseLeave)

@@ -37,7 +37,7 @@ Partial Public Class UserVerkabelungitem
             ' Only one run stays highlighted: the previous region is set back to normal before its
             ' slot is replaced.
             If Me.m_reset IsNot Nothing Then
-                Me.m_reset.setNormal()
+                Me.m_reset.now()
             End If
 
             ' The region remembers the matching MouseLeave handler so it can undo this highlight
@@ -98,7 +98,7 @@ Partial Public Class UserVerkabelungitem
                 Me.Parent.Focus()
             End If
             If Me.m_reset IsNot Nothing Then
-                Me.m_reset.setNormal()
+                Me.m_reset.now()
             End If
 
             Me.m_reset = New resetRegion(sender, e, AddressOf openVerkabelungMV2bisPV_MouseLeave)

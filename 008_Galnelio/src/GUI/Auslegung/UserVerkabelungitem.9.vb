@@ -81,7 +81,7 @@ Namespace GUI.Auslegung
                     ' Only one pending reset is kept: the previous one is disposed before a new
                     ' one is bound to this run's MouseLeave handler.
                     If m_reset IsNot Nothing Then
-                        m_reset.Dispose()
+                        m_reset.now()
                     End If
                     m_reset = New resetRegion(sender, e, AddressOf openVerkabelungWRbisPV_MouseLeave)
                 Catch ex As Exception
@@ -160,7 +160,7 @@ Namespace GUI.Auslegung
                         m_backgroundWorker.RunWorkerAsync()
                     End If
                     If m_reset IsNot Nothing Then
-                        m_reset.Dispose()
+                        m_reset.now()
                     End If
                     ' The reset is bound to the MouseLeave handler of this segment, so only its
                     ' own colour is restored.
@@ -227,7 +227,7 @@ Namespace GUI.Auslegung
                         m_backgroundWorker.RunWorkerAsync()
                     End If
                     If m_reset IsNot Nothing Then
-                        m_reset.Dispose()
+                        m_reset.now()
                     End If
                     m_reset = New resetRegion(sender, e, AddressOf openVerkabelungWRbisDCTrennschalter_MouseLeave)
                 Catch ex As Exception

@@ -53,7 +53,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 ' Resetting the previous region first means only one section stays highlighted.
@@ -159,7 +159,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungWRbisMV1_MouseLeave))
@@ -269,7 +269,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungDCTrennschalterbisYStecker_MouseLeave))
