@@ -10,14 +10,14 @@ Namespace GUI.ACAnschlussplan
 
             ' kWp is multiplied by 1000 to give W, and G29 drops trailing zeros, so 4.5 kWp shows
             ' as "4500".
-            Me.tbL1.Text = (p_Anschlussplan.PhasenleistungL1.PVSystemleistung_kWp * 1000).ToString("G29")
-            Me.tbL2.Text = (p_Anschlussplan.PhasenleistungL2.PVSystemleistung_kWp * 1000).ToString("G29")
-            Me.tbL3.Text = (p_Anschlussplan.PhasenleistungL3.PVSystemleistung_kWp * 1000).ToString("G29")
-            Me.tbSchieflast.Text = (p_Anschlussplan.Schieflast_kWp * 1000).ToString("G29")
+            Me.tbL1.Text = ((p_Anschlussplan.LeistungL1_W / 1000D) * 1000).ToString("G29")
+            Me.tbL2.Text = ((p_Anschlussplan.LeistungL2_W / 1000D) * 1000).ToString("G29")
+            Me.tbL3.Text = ((p_Anschlussplan.LeistungL3_W / 1000D) * 1000).ToString("G29")
+            Me.tbSchieflast.Text = ((p_Anschlussplan.Schieflast_VA / 1000D) * 1000).ToString("G29")
             ' The total is summed here from the three phases, not read from the plan.
-            Me.tbLGesamt.Text = ((p_Anschlussplan.PhasenleistungL1.PVSystemleistung_kWp +
-                                 p_Anschlussplan.PhasenleistungL2.PVSystemleistung_kWp +
-                                 p_Anschlussplan.PhasenleistungL3.PVSystemleistung_kWp) * 1000).ToString("G29")
+            Me.tbLGesamt.Text = (((p_Anschlussplan.LeistungL1_W / 1000D) +
+                                 (p_Anschlussplan.LeistungL2_W / 1000D) +
+                                 (p_Anschlussplan.LeistungL3_W / 1000D)) * 1000).ToString("G29")
 
         End Sub
 

@@ -107,6 +107,24 @@ Partial Public Class ACAnschlussPlan
         End Get
     End Property
 
+    ''' <summary>Die Unterverteilung, die die Seite zeigt: die erste angelegte (Nothing, solange keine angelegt ist).</summary>
+    Public ReadOnly Property Unterverteilung As ItemUnterverteilung
+        Get
+            If m_arrACAnschlussplanUnterverteilungItem Is Nothing OrElse m_arrACAnschlussplanUnterverteilungItem.Count = 0 Then Return Nothing
+            Return m_arrACAnschlussplanUnterverteilungItem(0)
+        End Get
+    End Property
+
+    ''' <summary>Der Trennschalter der Unterverteilung trägt den Strom der Hauptsicherung vor dem Zähler.</summary>
+    Public ReadOnly Property StandardTrennschalterNennstrom As Decimal
+        Get
+            Return getHauptACSicherungVorZaeler()
+        End Get
+    End Property
+
+    ''' <summary>Die Wechselrichter werden gleichmäßig auf die Phasen verteilt (Schalter der Seite).</summary>
+    Public Property GleichmaessigeVerteilung As Boolean
+
 End Class
 
 End Namespace
