@@ -151,7 +151,7 @@ Partial Public Class Verschaltung
 
             Dim iAnzahlModule As Integer
 
-            iAnzahlModule = Me.Strangaufbau.ModulAnzahl
+            iAnzahlModule = Me.calcGeneratorPVModulAnzahl()
 
             Dim energieAngebot As Decimal = Decimal.Zero
 
@@ -181,7 +181,7 @@ Partial Public Class Verschaltung
 
         Try
 
-            Dim iAnzahlModule As Integer = Me.Strangaufbau.ModulAnzahl
+            Dim iAnzahlModule As Integer = Me.calcGeneratorPVModulAnzahl()
 
             Dim EnergieAngebot As Decimal = Decimal.Zero
 
@@ -282,14 +282,14 @@ Partial Public Class Verschaltung
 
             ' Load in percent of DC rating. A zero rating throws, and the catch below returns
             ' zero.
-            Auslastung = Pmpp / Me.Wechselrichter.NennleistungDc_W * 100
+            Auslastung = Pmpp / Me.Wechselrichter.PdcNenn_W * 100
 
             Ertrag = Decimal.Zero
 
             PdcMax = Me.Wechselrichter.calcMaxEingangsleistung_W(Me.WechselrichterFaktor)
 
             Wirkungsgrad = Decimal.Zero
-            Wirkungsgrad = Me.Wechselrichter.calcWirkungsgrad_Prozent(Auslastung, Vmpp, Me.Strangaufbau.ModuleProStrang) / 100
+            Wirkungsgrad = Me.Wechselrichter.calcWirkungsgrad_Prozent(Auslastung, Vmpp, Me.Anschlussklemmenliste(0).AnzahlPVModule) / 100
 
             Faktor = Me.WechselrichterFaktor
             ' The replacement by 1 applies only to the AC cap. PdcMax above uses the raw
@@ -300,7 +300,7 @@ Partial Public Class Verschaltung
 
             If Global.ModPVscout.g_projekt.Einspeisemanagement OrElse Me.getAbriegelungFaktor() < 1 Then
 
-                PacMax = Me.Wechselrichter.NennleistungDc_W * Faktor
+                PacMax = Me.Wechselrichter.PdcNenn_W * Faktor
 
                 'Abriegelung
                 '------------------------------------------------------------
@@ -311,7 +311,7 @@ Partial Public Class Verschaltung
                 ' A zero DC rating falls back to the AC maximum, and that fallback is not
                 ' curtailed.
                 If PacMax = Decimal.Zero Then
-                    PacMax = Me.Wechselrichter.MaxLeistungAc_W * Faktor
+                    PacMax = Me.Wechselrichter.PacMax_VA * Faktor
                 End If
 
                 If Pmpp > PdcMax Then

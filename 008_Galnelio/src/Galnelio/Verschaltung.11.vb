@@ -221,12 +221,12 @@ Partial Public Class Verschaltung
 
         ' Multi-MPP inverters are compared against their total DC maximum. Example: 10 kW / 8 kW *
         ' 100 / 1 = 125 %.
-        If Me.Wechselrichter.MultiMPPTracker Then
+        If Me.Wechselrichter.AnzahlMppTracker > 1 Then
             '  MultiMPPTracker
-            Return Me.getPvStc_kW() / Me.Wechselrichter.PDcMaxGesamt_kW * 100 / gesamtleistung
+            Return Me.getPvStc_kW() / (Me.Wechselrichter.getPdcMax_W(1D) / 1000D) * 100 / gesamtleistung
         Else
             '  Nicht MultiMPPTracker
-            Return Me.getPvStc_kW() / Me.Wechselrichter.PDcMax_kW * 100 / gesamtleistung
+            Return Me.getPvStc_kW() / (Me.Wechselrichter.getPdcMax_W(1D) / 1000D) * 100 / gesamtleistung
         End If
 
     End Function

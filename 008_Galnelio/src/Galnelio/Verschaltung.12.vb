@@ -58,7 +58,7 @@ Namespace Galnelio
                     If Me.Wechselrichter.ListMPPTracker.Count >= 0 AndAlso p_MPPTrackerIndex <= Me.Wechselrichter.ListMPPTracker.Count Then
                         ' With at most one tracker, every terminal belongs to it, so the totals
                         ' over all terminals are used.
-                        If Me.Wechselrichter.Anzahl_MPPTracker > 1 Then
+                        If Me.Wechselrichter.AnzahlMppTracker > 1 Then
                             Dim startIndex As Integer = 0
                             Dim endeIndex As Integer = 0
                             Call Me.setStartUndEndeIndexDerKlemmen(p_MPPTrackerIndex, startIndex, endeIndex)
@@ -109,7 +109,7 @@ Namespace Galnelio
             Try
                 If p_MPPTrackerIndex >= 0 AndAlso Me.Wechselrichter IsNot Nothing AndAlso Me.Wechselrichter.ListMPPTracker IsNot Nothing Then
                     If Me.Wechselrichter.ListMPPTracker.Count >= 0 AndAlso p_MPPTrackerIndex <= Me.Wechselrichter.ListMPPTracker.Count Then
-                        If Me.Wechselrichter.Anzahl_MPPTracker > 1 Then
+                        If Me.Wechselrichter.AnzahlMppTracker > 1 Then
                             Dim startIndex As Integer = 0
                             Dim endeIndex As Integer = 0
                             Call Me.setStartUndEndeIndexDerKlemmen(p_MPPTrackerIndex, startIndex, endeIndex)

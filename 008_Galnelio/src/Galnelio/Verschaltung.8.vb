@@ -49,8 +49,8 @@ Partial Public Class Verschaltung
                     ' Sized like the distributor case: cold module voltage times the modules on
                     ' terminal 0, hot module current times all strings.
                     Dim dcFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
-                        CSng(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
-                        CSng(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
+                        CSng(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
+                        CSng(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                         p_anzStrings, False, False), Global.PVscout.Artikel.Freischalter)
                     If dcFreischalter IsNot Nothing Then
                         Me.Freischalterliste = New Galnelio.Stufe.Freischalter(dcFreischalter, 1)
@@ -94,17 +94,17 @@ Partial Public Class Verschaltung
                     ' capacity 18 gives 1.11, which needs at least two distributors. The first
                     ' part keeps the short-circuit current of one distributor's strings within the
                     ' inverter's maximum input current.
-                    If strangzahlProModulverteiler * Me.Strang.Kurzschlussstrom <= Me.Wechselrichter.EingangsstromMax And p_anzStraengeAufAlleModulverteiler / alleMoeglichenAnzahleinGespiegeltemRing <= i Then
+                    If strangzahlProModulverteiler * Me.PVModul.Isc_A <= Me.Wechselrichter.MaxEingangsstrom And p_anzStraengeAufAlleModulverteiler / alleMoeglichenAnzahleinGespiegeltemRing <= i Then
                         Dim gespiegelt As Boolean = False
                         ' Mirrored distribution is requested only when the strand allows it and
                         ' the combined MPP current over all i distributors exceeds 10.
-                        If strangzahlProModulverteiler * i * Me.Strang.MPPStrom > 10 And Me.Strang.IsGespiegelteAnschlussklemmenverteilung Then
+                        If strangzahlProModulverteiler * i * Me.PVModul.Impp_A > 10 And Me.Strang.IsGespiegelteAnschlussklemmenverteilung Then
                             gespiegelt = True
                         End If
                         Dim geeigneterModulverteiler As Galnelio.Artikel.Modulverteiler = CType(ModPVscout.getGeeignetenModulverteiler(CInt(strangzahlProModulverteiler), gespiegelt, False), Galnelio.Artikel.Modulverteiler)
                         If geeigneterModulverteiler IsNot Nothing _
-                            AndAlso (geeigneterModulverteiler.EingangstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * strangzahlProModulverteiler) _
-                            And geeigneterModulverteiler.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
+                            AndAlso (geeigneterModulverteiler.EingangstromMax >= CDbl(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * strangzahlProModulverteiler) _
+                            And geeigneterModulverteiler.EingangsspannungMax >= CDbl(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
 
                             Dim hinzugefuegteStraenge As Integer = 0
                             For intAnschluss As Integer = 0 To i - 1
@@ -141,8 +141,8 @@ Partial Public Class Verschaltung
                                 ' uses module current at maximum temperature, the highest value of
                                 ' each over the temperature range.
                                 Dim DCFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
-                                    CSng(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
-                                    CSng(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
+                                    CSng(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
+                                    CSng(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                                     i, False, True), Global.PVscout.Artikel.Freischalter)
 
                                 If Not DCFreischalter Is Nothing Then
@@ -234,11 +234,11 @@ Partial Public Class Verschaltung
 
                     ' intHalb here is the halved count when the isolator offers Y-connectors,
                     ' otherwise all strings.
-                    If intHalb * Me.Strang.Kurzschlussstrom <= Me.Wechselrichter.EingangsstromMax And _
+                    If intHalb * Me.PVModul.Isc_A <= Me.Wechselrichter.MaxEingangsstrom And _
                         intHalb / freischalter.AnzMPPTracker <= i AndAlso _
                         Not freischalter Is Nothing AndAlso _
-                        (freischalter.EingangsstromMax >= CDbl(Me.Strang.getModulstrom(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * intHalb) And _
-                        freischalter.EingangsspannungMax >= CDbl(Me.Strang.getModulspannung(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
+                        (freischalter.EingangsstromMax >= CDbl(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * intHalb) And _
+                        freischalter.EingangsspannungMax >= CDbl(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
                         Dim links As Integer = 0
                         For rechts As Integer = 0 To i - 1
                             Try

@@ -111,12 +111,12 @@ Partial Public Class UserAuslegungItem
         Dim leistungDC As Decimal = 0
         Dim leistungDCFormatiert As String = String.Empty
 
-        If p_Wechselrichter.PNomInW > 1000 Then
-            leistungDC = p_Wechselrichter.PNomInW / 1000
+        If p_Wechselrichter.PdcNenn_W > 1000 Then
+            leistungDC = p_Wechselrichter.PdcNenn_W / 1000
             leistungDCFormatiert = leistungDC.ToString("0.00")
             einheitDC = "kW"
         Else
-            leistungDC = p_Wechselrichter.PNomInW
+            leistungDC = p_Wechselrichter.PdcNenn_W
             leistungDCFormatiert = leistungDC.ToString("0")
         End If
 
@@ -156,7 +156,7 @@ Partial Public Class UserAuslegungItem
         ueberschrift(24) = Sprache.getText("Wirkungsgrad")
         ueberschrift(25) = " : "
         ' EtaMax is a fraction rounded to a whole percent, so 0.978 shows as "98".
-        ueberschrift(26) = (p_Wechselrichter.EtaMax * 100).ToString("0")
+        ueberschrift(26) = (p_Wechselrichter.EtaMax_Absolute * 100).ToString("0")
         ueberschrift(27) = " %" & vbNewLine
 
         ueberschrift(28) = Sprache.getText("Anzahl MPP-Tracker")

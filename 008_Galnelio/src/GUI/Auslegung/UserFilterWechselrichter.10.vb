@@ -183,7 +183,7 @@ Partial Public Class UserFilterWechselrichter
 
         If e.Item IsNot Nothing Then
             ' Every manufacturer item's Tag must hold a Wechselrichter, or this cast throws.
-            If CType(e.Item.Tag, Wechselrichter).IsSolarEdge Then
+            If CType(e.Item.Tag, Wechselrichter).IstSolarEdge Then
                 If e.Item.Checked Then
                     ' Checking presets optimizer type P. Unchecking only clears the flag and
                     ' leaves the type as it was.

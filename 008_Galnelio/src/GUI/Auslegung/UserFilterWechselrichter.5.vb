@@ -129,7 +129,7 @@ Namespace GUI.Auslegung
 
             'Listview füllen
             For Each wechselrichter In p_arrWechselrichter
-                If wechselrichter IsNot Nothing AndAlso wechselrichter.IstAktiv Then
+                If wechselrichter IsNot Nothing AndAlso wechselrichter.isAktiv() Then
                     itm = New ListViewItem(CStr(spalte))
                     itm.Tag = wechselrichter
                     ' New rows start ticked. A saved selection is applied later through
@@ -168,13 +168,13 @@ Namespace GUI.Auslegung
                         sub_Items.Add(Galnelio.Sprache.language.getText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(51608)))
                     End If
 
-                    If wechselrichter.IstDreiphasig Then
+                    If wechselrichter.AnzahlPhasen = 3 Then
                         sub_Items.Add(Galnelio.Sprache.language.getText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(183386)))
                     Else
                         sub_Items.Add(Galnelio.Sprache.language.getText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(183404)))
                     End If
 
-                    sub_Items.Add(CStr(wechselrichter.Nennleistung))
+                    sub_Items.Add(CStr(wechselrichter.NennleistungAC))
 
                     If wechselrichter.Blindleistungsfaehig Then
                         sub_Items.Add(Galnelio.Sprache.language.getText(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(51600)))
