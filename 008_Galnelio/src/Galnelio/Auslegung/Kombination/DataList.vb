@@ -12,6 +12,12 @@ Namespace Galnelio.Auslegung.Kombination
             m_listKombinationen = New List(Of Data)
         End Sub
 
+        ''' <summary>Neue Liste mit denselben Kombinationen (die Kombinationen selbst werden nicht kopiert).</summary>
+        Public Sub New(ByVal p_Liste As DataList)
+            m_listKombinationen = New List(Of Data)
+            If p_Liste IsNot Nothing Then m_listKombinationen.AddRange(p_Liste.m_listKombinationen)
+        End Sub
+
         Public Function getKombinationen() As List(Of Data)
             Return m_listKombinationen
         End Function
