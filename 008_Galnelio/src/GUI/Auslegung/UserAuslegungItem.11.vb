@@ -140,10 +140,10 @@ Partial Public Class UserAuslegungItem
         End If
 
         If m_Verschaltung IsNot Nothing AndAlso p_ZeichneStufe Then
-            If m_Verschaltung.Strings IsNot Nothing AndAlso m_Verschaltung.Strings.Count > 0 Then
+            If m_Verschaltung.getAnzahlStraengeGesamt() > 0 Then
                 ' The text area is 6 pixels shorter than the bitmap, so the count sits higher than
                 ' in stage 1.
-                g.DrawString(m_Verschaltung.Strings.Count & "x", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, bm_w, bm_h - 6), m_strF)
+                g.DrawString(m_Verschaltung.getAnzahlStraengeGesamt() & "x", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, bm_w, bm_h - 6), m_strF)
             End If
         End If
         PictureBoxStufe2.Image = bmp

@@ -25,11 +25,11 @@ Partial Public Class UserAuslegungItem
         End If
 
         With Me.m_Verschaltung
-            For Each item As Anschlussklemme.Data In .PositionList.ToArray()
+            For Each item As Anschlussklemme.Data In .ArrAnschlussklemmen.ArrAnschlussklemmen
                 If item Is Nothing Then
                     Continue For
                 End If
-                m_anzModule += item.Anzahl
+                m_anzModule += item.AnzStrings * item.AnzModuleProString
             Next
 
             ' Only direct child picture boxes get the menu; unsetVerschaltung removes it from the
@@ -73,7 +73,7 @@ Partial Public Class UserAuslegungItem
 
             Dim moduleList As New List(Of PVModul)
 
-            For Each item As Anschlussklemme.Data In m_Verschaltung.PositionList.ToArray()
+            For Each item As Anschlussklemme.Data In m_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen
                 ' A null module passes the Contains test because none is ever added, so the next
                 ' check drops it.
                 If item Is Nothing OrElse moduleList.Contains(item.Modul) Then
@@ -144,7 +144,7 @@ Partial Public Class UserAuslegungItem
 
                 Dim moduleList As New List(Of PVModul)
 
-                For Each item As Anschlussklemme.Data In p_Verschaltung.PositionList.ToArray()
+                For Each item As Anschlussklemme.Data In p_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen
                     If item Is Nothing OrElse moduleList.Contains(item.Modul) Then
                         Continue For
                     End If

@@ -93,6 +93,55 @@ Namespace Galnelio.Auslegung
             Return summe
         End Function
 
+        ' Die Werte je MPP-Tracker unter den Namen, unter denen die Prüfungen in ModPVscout sie lesen
+        ' (Index = MPP-Tracker, wie getPVModulAnMPPT).
+
+        ''' <summary>Das Modul am MPP-Tracker; ohne belegte Klemme dort das Modul der Verschaltung.</summary>
+        Public ReadOnly Property Modul(Optional ByVal p_MPPT As Integer = 0) As Galnelio.Artikel.PVModul
+            Get
+                Dim modulAnMPPT As Galnelio.Artikel.PVModul = getPVModulAnMPPT(p_MPPT)
+                If modulAnMPPT Is Nothing Then Return PVModul
+                Return modulAnMPPT
+            End Get
+        End Property
+
+        Public ReadOnly Property Strings(ByVal p_MPPT As Integer) As Integer
+            Get
+                Return getStringsAmMPPT(p_MPPT)
+            End Get
+        End Property
+
+        Public ReadOnly Property ModuleProString(ByVal p_MPPT As Integer) As Integer
+            Get
+                Return getModuleProStringAmMPPT(p_MPPT)
+            End Get
+        End Property
+
+        ''' <summary>Module am MPP-Tracker; ohne Tracker (-1) alle Module der Verschaltung.</summary>
+        Public ReadOnly Property AnzahlModule(Optional ByVal p_MPPT As Integer = -1) As Integer
+            Get
+                If p_MPPT < 0 Then Return getModuleAnzahl()
+                Return getAnzahlModuleAnMPPT(p_MPPT)
+            End Get
+        End Property
+
+        Public Function getAusrichtung(ByVal p_MPPT As Integer) As Double
+            Return getAusrichtungAnMPPT(p_MPPT)
+        End Function
+
+        Public Function getNeigung(ByVal p_MPPT As Integer) As Double
+            Return getNeigungAnMPPT(p_MPPT)
+        End Function
+
+        Public Property ID As String
+            Get
+                Return getId()
+            End Get
+            Set(value As String)
+                setId(value)
+            End Set
+        End Property
+
     End Class
 
 End Namespace
