@@ -90,7 +90,7 @@ Partial Public Class UserAuslegungItem
             Dim title As String = String.Empty
             For Each modul As PVModul In moduleList
                 ' Two modules "A" (300) and "B" (320) give "A 300 B 320 ", with a trailing space.
-                title = title & modul.Name & " " & modul.P_Max & " "
+                title = title & modul.Name & " " & modul.Pmpp_W & " "
             Next
 
 
@@ -153,7 +153,7 @@ Partial Public Class UserAuslegungItem
 
                 Dim title As String = String.Empty
                 For Each modul As PVModul In moduleList
-                    title = title & modul.Name & " " & modul.P_Max & " "
+                    title = title & modul.Name & " " & modul.Pmpp_W & " "
                 Next
 
 

@@ -56,6 +56,25 @@ Partial Public Class UserAuslegungItem
         End Get
     End Property
 
+    ' Beschreibung und Summenleistung der Verkabelungszeile stehen in denselben Fußzeilen.
+    Protected ReadOnly Property lblDescription As Galnelio.Controls.LabelLanguage
+        Get
+            Return LblItem22_Spalte
+        End Get
+    End Property
+
+    Protected ReadOnly Property lblSummenleistung As Galnelio.Controls.Label
+        Get
+            Return LblItem11
+        End Get
+    End Property
+
+    Protected ReadOnly Property picVerkabelungMV2bisPV As Galnelio.Controls.PictureBox
+        Get
+            Return picStufe45
+        End Get
+    End Property
+
     Protected ReadOnly Property lblMV As Galnelio.Controls.LabelLanguage
         Get
             Return LblKopf3

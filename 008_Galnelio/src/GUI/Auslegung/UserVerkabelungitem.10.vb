@@ -13,7 +13,7 @@ Namespace GUI.Auslegung
                 Me.Cursor = Cursors.Hand
                 ' One tooltip text, built for the DCF section, is attached to every element of the
                 ' section, so hovering any part shows the same text.
-                tooltipInhalt = getTooltipStringEs(PerepherieIndex.DCF)
+                tooltipInhalt = gettooltiptext(PerepherieIndex.DCF)
                 drawBorder(Linie45.Name, Linie23.Name)
 
                 setzeFarbeLinie12(m_ColorHighlighting)
@@ -22,7 +22,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild2(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt2)
-                m_tt2.SetToolTip(Bild2, tooltipInhalt)
+                m_tt2.SetToolTip(picStufe2, tooltipInhalt)
 
                 setzeFarbeLinie23(m_ColorHighlighting)
                 RemoveToolTip(m_tt23)
@@ -30,7 +30,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild3(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt3)
-                m_tt3.SetToolTip(Bild3, tooltipInhalt)
+                m_tt3.SetToolTip(picStufe3, tooltipInhalt)
 
                 setzeFarbeLinie34(m_ColorHighlighting)
                 RemoveToolTip(m_tt34)
@@ -103,7 +103,7 @@ Namespace GUI.Auslegung
             Dim tooltipInhalt As String
             If TypeOf (sender) Is Galnelio.Controls.PictureBox Then
                 Me.Cursor = Cursors.Hand
-                tooltipInhalt = getTooltipStringEs(PerepherieIndex.WR)
+                tooltipInhalt = gettooltiptext(PerepherieIndex.WR)
 
                 setzeFarbeLinie01(m_ColorHighlighting)
                 RemoveToolTip(m_tt01)
@@ -119,7 +119,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild2(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt2)
-                m_tt2.SetToolTip(Bild2, tooltipInhalt)
+                m_tt2.SetToolTip(picStufe2, tooltipInhalt)
 
                 setzeFarbeLinie23(m_ColorHighlighting)
                 RemoveToolTip(m_tt23)
@@ -127,7 +127,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild3(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt3)
-                m_tt3.SetToolTip(Bild3, tooltipInhalt)
+                m_tt3.SetToolTip(picStufe3, tooltipInhalt)
 
                 ' This section ends at the Y connector, so Linie34 uses the Y-connector colouring
                 ' and Bild4 and Linie45 stay unchanged.

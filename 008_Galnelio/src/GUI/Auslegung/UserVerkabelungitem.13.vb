@@ -149,7 +149,7 @@ Partial Public Class UserVerkabelungitem
                         ' types are always listed.
                         If strecke.Streckentyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             If strecke.Stecker = Galnelio.Typ.Stecker.STECKER Then
-                                spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Querschnitt) & ""
+                                spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
                                 ' i counts listed entries only. With Count = 3, entries 0 and 1
                                 ' get the separator and the third does not.
                                 If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
@@ -165,7 +165,7 @@ Partial Public Class UserVerkabelungitem
                                 spannungsabfallText = String.Empty
                             End If
                         Else
-                            spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Querschnitt) & ""
+                            spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
                             If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
                                 spannungsabfallText = spannungsabfallText & ""
                             End If

@@ -44,7 +44,7 @@ Namespace GUI.Auslegung
 
             ' Unlike drawBorder, this draws straight onto the image already held by the stage
             ' picture box.
-            bmWR = CType(pic_stufe23.Image, Bitmap)
+            bmWR = CType(picStufe23.Image, Bitmap)
             g = Graphics.FromImage(bmWR)
             g.SmoothingMode = SmoothingMode.AntiAlias
 
@@ -63,7 +63,7 @@ Namespace GUI.Auslegung
             g.DrawString(CStr(m_Verschaltung.KabelMV1zuMV2.Laenge), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
             m_strfWR.Alignment = StringAlignment.Center
 
-            pic_stufe23.Image = bmWR
+            picStufe23.Image = bmWR
 
         End Sub
 
@@ -94,7 +94,7 @@ Namespace GUI.Auslegung
                 Exit Sub
             End If
 
-            bmPV = CType(pic_stufe45.Image, Bitmap)
+            bmPV = CType(picStufe45.Image, Bitmap)
 
             ' Summe der Kabellaengen aller Straenge
             For i = 0 To m_Verschaltung.KabelMV2zuPV.Kabel.GetLength(0) - 1
@@ -115,7 +115,7 @@ Namespace GUI.Auslegung
             g.DrawString(CStr(summeLaenge), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
             m_strfWR.Alignment = StringAlignment.Center
 
-            pic_stufe45.Image = bmPV
+            picStufe45.Image = bmPV
 
         End Sub
 

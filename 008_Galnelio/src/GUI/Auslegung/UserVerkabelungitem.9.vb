@@ -19,7 +19,7 @@ Namespace GUI.Auslegung
             If TypeOf sender Is Galnelio.Controls.PictureBox Then
                 ' Every segment of the run, from the inverter to the PV strings, gets the same
                 ' inverter-side tooltip text.
-                Dim verbindungsText As String = holeTooltipText(Galnelio.Typ.PerepherieIndex.WR)
+                Dim verbindungsText As String = gettooltiptext(Galnelio.Typ.PerepherieIndex.WR)
 
                 faerbeVerkabelungWRbisDCTrennschalter(m_ColorHighlighting)
                 RemoveToolTip(m_tt01)
@@ -90,7 +90,7 @@ Namespace GUI.Auslegung
                     Throw
 #End If
 
-                    Call Log.Write(ex.Message & " " & ex.StackTrace)
+                    Call Log(ex.Message & " " & ex.StackTrace)
                 End Try
             End If
 
@@ -150,7 +150,7 @@ Namespace GUI.Auslegung
                 drawBorder(picVerkabelungMV2bisYStecker.Name, "")
 
                 RemoveToolTip(m_tt34)
-                m_tt34.SetToolTip(picVerkabelungMV2bisYStecker, holeTooltipText(Galnelio.Typ.PerepherieIndex.MV2))
+                m_tt34.SetToolTip(picVerkabelungMV2bisYStecker, gettooltiptext(Galnelio.Typ.PerepherieIndex.MV2))
             Else
                 Try
                     markiereVerkabelungMV2bisYStecker(m_ColorHighlighting)
@@ -171,7 +171,7 @@ Namespace GUI.Auslegung
                     Throw
 #End If
 
-                    Call Log.Write(ex.Message & " " & ex.StackTrace)
+                    Call Log(ex.Message & " " & ex.StackTrace)
                 End Try
             End If
 
@@ -213,7 +213,7 @@ Namespace GUI.Auslegung
                 Me.BackColor = Color.AliceBlue
 
                 RemoveToolTip(m_tt01)
-                m_tt01.SetToolTip(picVerkabelungWRbisDCTrennschalter, holeTooltipText(Galnelio.Typ.PerepherieIndex.WR))
+                m_tt01.SetToolTip(picVerkabelungWRbisDCTrennschalter, gettooltiptext(Galnelio.Typ.PerepherieIndex.WR))
 
                 markiereVerkabelungWRbisDCTrennschalter(m_ColorHighlighting)
                 ' An empty second name limits the border to this one segment.
@@ -236,7 +236,7 @@ Namespace GUI.Auslegung
                     Throw
 #End If
 
-                    Call Log.Write(ex.Message & " " & ex.StackTrace)
+                    Call Log(ex.Message & " " & ex.StackTrace)
                 End Try
             End If
 

@@ -28,7 +28,7 @@ Partial Public Class UserVerkabelungitem
 
             Me.Cursor = Cursors.Hand
 
-            text = holeTooltipText(PerepherieIndex.YST)
+            text = gettooltiptext(PerepherieIndex.YST)
 
             zeichneKabel45(m_ColorHighlighting)
 
@@ -125,7 +125,7 @@ Partial Public Class UserVerkabelungitem
 
             zeichneKabel01(m_ColorHighlighting)
 
-            text = holeTooltipText(PerepherieIndex.WR)
+            text = gettooltiptext(PerepherieIndex.WR)
 
             RemoveToolTip(m_tt01)
             m_tt01.SetToolTip(picKabel01, text)
@@ -224,7 +224,7 @@ Partial Public Class UserVerkabelungitem
 
             zeichneKabel12(m_ColorHighlighting)
 
-            text = holeTooltipText(PerepherieIndex.DCF)
+            text = gettooltiptext(PerepherieIndex.DCF)
 
             RemoveToolTip(m_tt12)
             m_tt12.SetToolTip(picKabel12, text)
