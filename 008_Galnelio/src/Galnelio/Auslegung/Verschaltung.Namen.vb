@@ -142,6 +142,20 @@ Namespace Galnelio.Auslegung
             End Set
         End Property
 
+        ''' <summary>Die Optimierer-Stufe der Verschaltung (Nothing ohne Optimierer).</summary>
+        Public Property Stufe As Galnelio.Auslegung.Stufe.DCOptimierer
+            Get
+                Return DCOptimierer
+            End Get
+            Set(value As Galnelio.Auslegung.Stufe.DCOptimierer)
+                DCOptimierer = value
+            End Set
+        End Property
+
+        Public Function getOptimizerBelegung() As Galnelio.Auslegung.Stufe.DCOptimierer
+            Return DCOptimierer
+        End Function
+
     End Class
 
 End Namespace
