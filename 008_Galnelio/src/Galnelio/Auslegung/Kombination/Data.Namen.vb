@@ -1,0 +1,59 @@
+Namespace Galnelio.Auslegung.Kombination
+
+    ' Summen und Werte der Kombination unter den Namen, unter denen Ausdrucke, Wirtschaftlichkeit,
+    ' ERP-Export und die Auslegungsseiten sie lesen.
+    Partial Public Class Data
+
+        ''' <summary>Summe der AC-Nennleistungen der Wechselrichter (VA = W bei cos phi 1).</summary>
+        Public Function getGesamtACNennLeistung_W(ByVal p_gruppiert As Boolean) As Double
+            Dim summe As Double = 0
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungen(i) Is Nothing OrElse m_listVerschaltungen(i).Wechselrichter Is Nothing Then Continue For
+                summe += getGewicht(i, p_gruppiert) * CDbl(m_listVerschaltungen(i).Wechselrichter.PacNenn_VA)
+            Next
+            Return summe
+        End Function
+
+        ''' <summary>Die PV-Leistung (STC) der ganzen Kombination in W.</summary>
+        Public Function getWattLeistungTotal(ByVal p_gruppiert As Boolean) As Double
+            Return getGesamtPVLeistung_W(p_gruppiert)
+        End Function
+
+        ''' <summary>Der Jahresertrag der ganzen Kombination in kWh.</summary>
+        Public Function JahresErtrag_kWh(ByVal p_gruppiert As Boolean) As Double
+            Return getGesamtErtrag_kWh(p_gruppiert)
+        End Function
+
+        ''' <summary>Der Wechselrichter der ersten Verschaltung (Nothing ohne Verschaltung).</summary>
+        Public ReadOnly Property Wechselrichter As Global.PVscout.Artikel.Wechselrichter
+            Get
+                For Each verschaltung As Verschaltung In m_listVerschaltungen
+                    If verschaltung IsNot Nothing AndAlso verschaltung.Wechselrichter IsNot Nothing Then Return verschaltung.Wechselrichter
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Performance Ratio der Kombination: die der Verschaltungen, gewichtet mit ihrer PV-Leistung
+        ''' (wie oft verbaut eingerechnet); 0 ohne PV-Leistung.
+        ''' </summary>
+        Public Function getPerformanceRatio_Prozent(Optional ByVal p_gruppiert As Boolean = False) As Double
+            Dim summeLeistung As Double = 0
+            Dim summeGewichtet As Double = 0
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungen(i) Is Nothing Then Continue For
+                Dim leistung As Double = getGewicht(i, p_gruppiert) * CDbl(m_listVerschaltungen(i).getGesamtPVLeistung_W())
+                summeLeistung += leistung
+                summeGewichtet += leistung * m_listVerschaltungen(i).PerformanceRatio_prozent
+            Next
+            If summeLeistung = 0 Then Return 0
+            Return summeGewichtet / summeLeistung
+        End Function
+
+        ''' <summary>Die Kombination wurde von Hand nachbearbeitet (manuelle Nachverschaltung).</summary>
+        Public Property ManuellBearbeitet As Boolean
+
+    End Class
+
+End Namespace
