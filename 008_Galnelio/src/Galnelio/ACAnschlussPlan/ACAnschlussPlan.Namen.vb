@@ -125,6 +125,38 @@ Partial Public Class ACAnschlussPlan
     ''' <summary>Die Wechselrichter werden gleichmäßig auf die Phasen verteilt (Schalter der Seite).</summary>
     Public Property GleichmaessigeVerteilung As Boolean
 
+    ' Die Werte, mit denen ModPVscout.60 nach dem Anlegen der Wechselrichter die Anschlussleistung
+    ' prüft (Spannung mal Strom mal Phasenfaktor).
+
+    ''' <summary>Verteilt die angelegten Wechselrichter auf die Phasen (erstelleAnschlussplan).</summary>
+    Public Sub aktualisiereWechselrichterListe()
+        erstelleAnschlussplan()
+    End Sub
+
+    ''' <summary>Spannung eines Außenleiters gegen N.</summary>
+    Public ReadOnly Property Nennspannung_V As Decimal
+        Get
+            Return c_AusenleitungsSpannung_V
+        End Get
+    End Property
+
+    ''' <summary>Strom der am stärksten belasteten Phase (getMaximalenACStrom).</summary>
+    Public ReadOnly Property Nennstrom_A As Decimal
+        Get
+            Return getMaximalenACStrom()
+        End Get
+    End Property
+
+    ''' <summary>Drehstromanschluss: drei Außenleiter.</summary>
+    Public ReadOnly Property Phasenfaktor As Decimal
+        Get
+            Return 3D
+        End Get
+    End Property
+
+    ''' <summary>Die Anlage ist auf Netzrückspeisung ausgelegt (ab 30 kVA gesetzt).</summary>
+    Public Property NetzurückspeisungAusgelegt As Boolean
+
 End Class
 
 End Namespace
