@@ -59,5 +59,172 @@ Partial Public Class UserFilterWechselrichter
         End Get
     End Property
 
+    ' Weitere Namen der Teile für dieselben Steuerelemente: Wechselrichter- und Herstellerliste,
+    ' Auswahl der gespeicherten Filter (ihr Handler heißt comboFilterWaehlen_SelectedIndexChanged),
+    ' Technologie, Datenbankstand, Montageort, DC-Optimierer, die Grenzen der DC- und AC-Nennleistung,
+    ' Herstellerfilter, die Auswahlfelder, die das Kästchen eines Kriteriums freigibt, die Teilung der Seite und das Menü der Herstellerliste.
+
+    Private ReadOnly Property m_listAlleWechselrichter As Galnelio.Controls.ListView
+        Get
+            Return lvListe
+        End Get
+    End Property
+
+    Private ReadOnly Property lvWechselrichter As Galnelio.Controls.ListView
+        Get
+            Return lvListe
+        End Get
+    End Property
+
+    Private ReadOnly Property m_listHersteller As Galnelio.Controls.ListView
+        Get
+            Return lvHersteller
+        End Get
+    End Property
+
+    Private ReadOnly Property m_comboWechselrichterFilter As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboFilterWaehlen
+        End Get
+    End Property
+
+    Private ReadOnly Property m_btnVorhandeneFilterAuswaehlen As System.Windows.Forms.CheckBox
+        Get
+            Return cbVorhandenenFilterVerwenden
+        End Get
+    End Property
+
+    Private ReadOnly Property cbxTechnologie As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboTechnologie
+        End Get
+    End Property
+
+    Private ReadOnly Property cbxDatenbank As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboDatenbank
+        End Get
+    End Property
+
+    Private ReadOnly Property lblDatenbank As Galnelio.Controls.LabelLanguage
+        Get
+            Return labDatenbank
+        End Get
+    End Property
+
+    Private ReadOnly Property cbxNEAMontageort As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboIndoorOutdoor
+        End Get
+    End Property
+
+    Private ReadOnly Property bpi_Optimierer As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboDCOptimizer
+        End Get
+    End Property
+
+    Private ReadOnly Property tbxDCMin As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbDCNennLeistungVon
+        End Get
+    End Property
+
+    Private ReadOnly Property tbxDCMax As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbDCNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property tbxACMin As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbACNennLeistungVon
+        End Get
+    End Property
+
+    Private ReadOnly Property tbxACMax As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbACNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property nudPdcMax As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbDCNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property nudPacMax As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbACNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property lblPdcMax As Galnelio.Controls.LabelLanguage
+        Get
+            Return labDCNennLeistung
+        End Get
+    End Property
+
+    Private ReadOnly Property lblPacMax As Galnelio.Controls.LabelLanguage
+        Get
+            Return labACNennLeistung
+        End Get
+    End Property
+
+    Private ReadOnly Property cbHerstellerFilter As System.Windows.Forms.CheckBox
+        Get
+            Return cbHerstellerWr
+        End Get
+    End Property
+
+    Private ReadOnly Property splitFilter As System.Windows.Forms.SplitContainer
+        Get
+            Return SplitContainer_UserFilterWR
+        End Get
+    End Property
+
+    Private ReadOnly Property tsmiAlleAuswaehlen As System.Windows.Forms.ToolStripMenuItem
+        Get
+            Return AlleAuswaehlenToolStripMenuItem
+        End Get
+    End Property
+
+    Private ReadOnly Property tsmiKeineAuswaehlen As System.Windows.Forms.ToolStripMenuItem
+        Get
+            Return KeinenAuswaehlenToolStripMenuItem
+        End Get
+    End Property
+
+    Private ReadOnly Property tsmiAuswahlUmkehren As System.Windows.Forms.ToolStripMenuItem
+        Get
+            Return AuswahlUmkehrenToolStripMenuItem
+        End Get
+    End Property
+
+    Private ReadOnly Property rbDCFreischalterEgal As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboDCFreischalter
+        End Get
+    End Property
+
+    Private ReadOnly Property RbIndoorOutdoor As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboIndoorOutdoor
+        End Get
+    End Property
+
+    Private ReadOnly Property rbAnzahlACPhasenEgal As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboAnzahlACPhasen
+        End Get
+    End Property
+
+    Private ReadOnly Property RbAkkukompatibelEgal As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboAkkukompatibel
+        End Get
+    End Property
+
 End Class
 End Namespace
