@@ -21,34 +21,34 @@ Public Class FrmWechselrichterInfo
     Private Sub initData(pVerschaltung As Verschaltung)
         labNennleistungDC.setDescription(getText(10251))
         labNennleistungDC.setUnit(getText(10252))
-        labNennleistungDC.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PdcNenn_W / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
+        labNennleistungDC.setValue(pVerschaltung.Wechselrichter.PdcNenn_W / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
         ' The maximum AC power is only filled when DC nominal power exceeds AC nominal power;
         ' otherwise that label keeps its designer state.
-        If pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PdcNenn_W > pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PacNenn_VA Then
+        If pVerschaltung.Wechselrichter.PdcNenn_W > pVerschaltung.Wechselrichter.PacNenn_VA Then
             labNennleistungAC.setDescription(getText(10253))
             labNennleistungAC.setUnit(getText(10252))
-            labNennleistungAC.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PacNenn_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
+            labNennleistungAC.setValue(pVerschaltung.Wechselrichter.PacNenn_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
             labMaxACLeistung.setDescription(getText(10266))
             labMaxACLeistung.setUnit(getText(10252))
-            labMaxACLeistung.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PacMax_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
+            labMaxACLeistung.setValue(pVerschaltung.Wechselrichter.PacMax_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
         Else
             labNennleistungAC.setDescription(getText(10253))
             labNennleistungAC.setUnit(getText(10252))
-            labNennleistungAC.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.PacNenn_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
+            labNennleistungAC.setValue(pVerschaltung.Wechselrichter.PacNenn_VA / 1000, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
         End If
         labSchutzart.setDescription(getText(10254))
         labSchutzart.setUnit("IP")
-        labSchutzart.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.SchutzartIP, Enums.Maske.ZahlOhneNachkommaStellen)
+        labSchutzart.setValue(pVerschaltung.Wechselrichter.SchutzartIP, Enums.Maske.ZahlOhneNachkommaStellen)
         labMaxWirkungsgrad.setDescription(getText(10268) & " (" & getText(10269) & ")")
         labMaxWirkungsgrad.setUnit("%")
         ' A fraction becomes a percentage: 0.975 gives 97.5.
-        labMaxWirkungsgrad.setValue(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.EtaMax_Absolute * 100, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
-        labWechselrichterherstellerWert.Text = pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.Typ.Hersteller
-        ' Typ.Typ must start with Hersteller plus one separator character, which are cut off:
+        labMaxWirkungsgrad.setValue(pVerschaltung.Wechselrichter.EtaMax_Absolute * 100, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
+        labWechselrichterherstellerWert.Text = pVerschaltung.Wechselrichter.Hersteller
+        ' Typ must start with Hersteller plus one separator character, which are cut off:
         ' Hersteller "ABC" and Typ "ABC X-5000" give "X-5000". A shorter Typ throws
         ' ArgumentOutOfRangeException.
-        labWechselrichtertypWert.Text = pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.Typ.Typ.Substring(pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.Typ.Hersteller.Length + 1, pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.Typ.Typ.Length - pVerschaltung.ArrAnschlussklemmen(0).Wechselrichter.Typ.Hersteller.Length - 1)
+        labWechselrichtertypWert.Text = pVerschaltung.Wechselrichter.Typ.Substring(pVerschaltung.Wechselrichter.Hersteller.Length + 1, pVerschaltung.Wechselrichter.Typ.Length - pVerschaltung.Wechselrichter.Hersteller.Length - 1)
     End Sub
 
 
