@@ -107,6 +107,56 @@ Partial Public Class ACAnschlussPlan
         End Get
     End Property
 
+    ''' <summary>Die Unterverteilung, die die Seite zeigt: die erste angelegte (Nothing, solange keine angelegt ist).</summary>
+    Public ReadOnly Property Unterverteilung As ItemUnterverteilung
+        Get
+            If m_arrACAnschlussplanUnterverteilungItem Is Nothing OrElse m_arrACAnschlussplanUnterverteilungItem.Count = 0 Then Return Nothing
+            Return m_arrACAnschlussplanUnterverteilungItem(0)
+        End Get
+    End Property
+
+    ''' <summary>Der Trennschalter der Unterverteilung trägt den Strom der Hauptsicherung vor dem Zähler.</summary>
+    Public ReadOnly Property StandardTrennschalterNennstrom As Decimal
+        Get
+            Return getHauptACSicherungVorZaeler()
+        End Get
+    End Property
+
+    ''' <summary>Die Wechselrichter werden gleichmäßig auf die Phasen verteilt (Schalter der Seite).</summary>
+    Public Property GleichmaessigeVerteilung As Boolean
+
+    ' Die Werte, mit denen ModPVscout.60 nach dem Anlegen der Wechselrichter die Anschlussleistung
+    ' prüft (Spannung mal Strom mal Phasenfaktor).
+
+    ''' <summary>Verteilt die angelegten Wechselrichter auf die Phasen (erstelleAnschlussplan).</summary>
+    Public Sub aktualisiereWechselrichterListe()
+        erstelleAnschlussplan()
+    End Sub
+
+    ''' <summary>Spannung eines Außenleiters gegen N.</summary>
+    Public ReadOnly Property Nennspannung_V As Decimal
+        Get
+            Return c_AusenleitungsSpannung_V
+        End Get
+    End Property
+
+    ''' <summary>Strom der am stärksten belasteten Phase (getMaximalenACStrom).</summary>
+    Public ReadOnly Property Nennstrom_A As Decimal
+        Get
+            Return getMaximalenACStrom()
+        End Get
+    End Property
+
+    ''' <summary>Drehstromanschluss: drei Außenleiter.</summary>
+    Public ReadOnly Property Phasenfaktor As Decimal
+        Get
+            Return 3D
+        End Get
+    End Property
+
+    ''' <summary>Die Anlage ist auf Netzrückspeisung ausgelegt (ab 30 kVA gesetzt).</summary>
+    Public Property NetzurückspeisungAusgelegt As Boolean
+
 End Class
 
 End Namespace
