@@ -25,6 +25,8 @@ Namespace Data
         '--- Implementierung der Schnittstellen (Interface Implementation)
         Public MustOverride Function getControl(ByVal pvmodule As IEnumerable(Of Controls.PVModul)) As Controls.IGeneratorEinheit Implements IGeneratoreinheit.getControl
         Public MustOverride Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul)) Implements IGeneratoreinheit.NachEinlesenAufrufen
+        ' Die Eckpunkte der Module der Einheit im Raum (eine Liste je Modul), bei der gegebenen Moduldicke
+        Default Public MustOverride ReadOnly Property Points3D(ByVal moduldicke_mm As Double) As IList(Of IList(Of Galnelio.Verschattung.Point3D))
 
         ' Interne Identifikation
         Private m_ID As Integer

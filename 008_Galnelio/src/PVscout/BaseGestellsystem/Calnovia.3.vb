@@ -318,7 +318,7 @@ Namespace PVscout.BaseGestellsystem
             End If
             ' The decision is left to the system created by erzeugeIGestellsystem, so one must
             ' have been created first.
-            Return m_IGestellsystem.istHochkantMontageZulaessig(myDachkonstruktion)
+            Return m_IGestellsystem.HochkantmontageMoeglich(myDachkonstruktion)
         End Function
 
         ''' <summary>
@@ -337,7 +337,7 @@ Namespace PVscout.BaseGestellsystem
             Else
                 myDachkonstruktion = CType(getDachkonstruktionFromStatik(), Galnelio.Typ.Dachkonstruktion)
             End If
-            Return m_IGestellsystem.istQuerMontageZulaessig(myDachkonstruktion)
+            Return m_IGestellsystem.QuermontageMoeglich(myDachkonstruktion)
         End Function
 
         Public Overrides Function getIllu() As System.Drawing.Bitmap

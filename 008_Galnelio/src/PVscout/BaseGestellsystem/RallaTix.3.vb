@@ -95,7 +95,7 @@ Partial Public Class RallaTix
         If Me.ParentPage IsNot Nothing Then
             dt = Me.ParentPage
         End If
-        Return Me.m_IGestellsystem.istHochkantMontageErlaubt(dt)
+        Return Me.m_IGestellsystem.HochkantmontageMoeglich(dt)
     End Function
     Public Overrides Function istQuerMontageZulaessig() As Boolean
         Dim dt As Galnelio.Typ.Dachkonstruktion
@@ -104,7 +104,7 @@ Partial Public Class RallaTix
             dt = Me.ParentPage
         End If
 
-        Return Me.m_IGestellsystem.istQuerMontageErlaubt(dt)
+        Return Me.m_IGestellsystem.QuermontageMoeglich(dt)
 
     End Function
     Public Overrides Function getIllu() As System.Drawing.Bitmap

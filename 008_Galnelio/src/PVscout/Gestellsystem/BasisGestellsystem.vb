@@ -59,13 +59,13 @@ Namespace PVscout.Gestellsystem
             End Set
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IGestellsystem.EndklemmAbstand_m
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return m_endKlemmabstand_m
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm As Decimal Implements IGestellsystem.HakenProQm
+        Public ReadOnly Property HakenProQm As Decimal Implements IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return 1
             End Get
@@ -95,7 +95,7 @@ Namespace PVscout.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m As Decimal Implements IGestellsystem.Toleranz_m
+        Public ReadOnly Property Toleranz_m As Decimal Implements IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return 0.1D
             End Get

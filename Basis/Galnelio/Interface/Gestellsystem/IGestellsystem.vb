@@ -9,11 +9,9 @@ Namespace Galnelio.Interface.Gestellsystem
     ''' Grenzen der Modulbelegung, das Setzen der Module und die Stückliste.
     ''' </summary>
     Public Interface IGestellsystem
-        Inherits IXmlSerializable, IToleranzBerechnung
+        Inherits IXmlSerializable
 
         ReadOnly Property IModulfeld As IModulfeld
-        ReadOnly Property EndklemmAbstand_m As Decimal
-        ReadOnly Property HakenProQm As Decimal
         ReadOnly Property Aufstaenderungswinkel_Grad As Decimal
         ReadOnly Property NeigungWinkel_Grad As Integer
         ReadOnly Property GesamtHoehe_mm As Double

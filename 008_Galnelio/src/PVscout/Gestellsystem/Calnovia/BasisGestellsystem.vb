@@ -124,6 +124,25 @@ Public MustInherit Class BasisGestellsystem
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+    ''' </summary>
+    Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+        Get
+            Return CInt(Me.Aufstaenderungswinkel_Grad)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+    ''' </summary>
+    Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+        Get
+            If Me.Modul Is Nothing Then Return 0
+            Return CDbl(Me.getModulHoehe_m(True)) * 1000
+        End Get
+    End Property
+
     Public MustOverride ReadOnly Property HochkantmontageMoeglich(ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HochkantmontageMoeglich
 
     Public MustOverride ReadOnly Property HorizontalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HorizontalAbstand_m

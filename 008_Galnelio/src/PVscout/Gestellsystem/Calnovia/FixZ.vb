@@ -207,7 +207,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
     ''' Shadows hides the base member, so callers holding a base-class reference get the base value,
     ''' not this constant.
     ''' </summary>
-    Public Shadows ReadOnly Property EndklemmAbstand_m() As Decimal
+    Public Shadows ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             Return c_ENDKLEMMABSTAND_M
         End Get
@@ -285,7 +285,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "Toleranz_m"
 
-    Public ReadOnly Property Toleranz_m() As Decimal
+    Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
         Get
             Return c_TOLERANZ_M
         End Get
@@ -317,7 +317,7 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #Region "Schienenkonfiguration, Homogen, Inhomogen"
 
-    Public ReadOnly Property HakenProQm() As Decimal
+    Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Dim gFaktorBreite As Integer = 100
             Dim gFaktorLaenge As Integer = 100

@@ -106,7 +106,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Set
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.EndklemmAbstand_m
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return c_ENDKLEMMABSTAND_M
             End Get
@@ -172,7 +172,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Toleranz_m
+        Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return c_TOLERANZ_M
             End Get
@@ -191,7 +191,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HakenProQm
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Dim Faktor_cm As Integer = 100
                 Dim Faktor As Integer = 100

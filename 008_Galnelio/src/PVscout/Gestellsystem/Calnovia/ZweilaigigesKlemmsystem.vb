@@ -132,7 +132,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         End Property
 
         REM Read Only Properties
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
             Get
                 'Abstand Endklemme zum PV-Modul
                 Return 0.02D
@@ -143,7 +143,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         ''' Estimates hooks per square metre on a reference field of 100 by 100 portrait modules.
         ''' The large field keeps the two end overhangs from dominating the ratio.
         ''' </summary>
-        ReadOnly Property HakenProQm() As Decimal
+        ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
             Get
                 Dim AnzahlModule As Integer = 100
                 Dim AnzahlModuleHorizontal As Integer = AnzahlModule

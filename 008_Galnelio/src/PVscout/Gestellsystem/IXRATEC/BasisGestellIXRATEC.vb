@@ -166,6 +166,25 @@ Namespace PVscout.Gestellsystem.IXRATEC
 			End Get
 		End Property
 
+		''' <summary>
+		''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+		''' </summary>
+		Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+			Get
+				Return CInt(Me.Aufstaenderungswinkel_Grad)
+			End Get
+		End Property
+
+		''' <summary>
+		''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+		''' </summary>
+		Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+			Get
+				If Me.Modul Is Nothing Then Return 0
+				Return CDbl(Me.getModulHoehe_m(True)) * 1000
+			End Get
+		End Property
+
 		MustOverride ReadOnly Property IModulfeld As Galnelio.Interface.Gestellsystem.IModulfeld Implements Galnelio.Interface.Gestellsystem.IGestellsystem.IModulfeld
 
 		MustOverride Function Copy() As Object Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Copy
@@ -430,7 +449,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
 		'Hakenmenge je Quadratmeter ausgeben
 
-		Function getHakenProQm(ByVal p_MaterialArt As Galnelio.Typ.Materialart) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getHakenProQm
+		Function getHakenProQm(ByVal p_MaterialArt As Galnelio.Typ.Materialart) As Decimal
 
 			Dim summe As Double = 0
 

@@ -76,7 +76,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             End Set
         End Property
 
-        Public Property Dachkonstruktion As Galnelio.Typ.Dachkonstruktion Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.Dachkonstruktion
+        Public Property Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
             Get
                 Return m_Dachkonstruktion
             End Get
@@ -199,7 +199,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
         ''' Gibt den Abstand der Endklemme von der Schienenkante an
         ''' </summary>
         ''' <returns>Der Abstand der Endklemme von der Schienenkante in Meter</returns>
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 ' The 0.03 m fallback is the same value as c_ENDKLEMMABSTAND_M. Both the
                 ' missing-clamp case and the missing-database-entry case fall back to it.
@@ -212,7 +212,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return getHakenProQm(Me.MaterialArt)
             End Get
@@ -282,7 +282,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m() As Decimal
+        Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return 0D
             End Get

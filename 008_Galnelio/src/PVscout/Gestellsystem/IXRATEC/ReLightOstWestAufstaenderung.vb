@@ -257,7 +257,7 @@ Partial Public Class ReLightOstWestAufstaenderung
         End Get
     End Property
 
-    Public ReadOnly Property Toleranz_m As Decimal
+    Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
         Get
             ' 1 mm.
             Return 0.001

@@ -152,6 +152,25 @@ Namespace PVscout.Gestellsystem.LANNELIA
         End Property
 
         ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
+        ''' <summary>
         ''' In m.
         ''' </summary>
         Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
@@ -206,7 +225,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
 #Region "Sonstige Functions"
         MustOverride ReadOnly Property IModulfeld() As Galnelio.Interface.Gestellsystem.IModulfeld Implements Galnelio.Interface.Gestellsystem.IGestellsystem.IModulfeld
-        MustOverride Function Copy() As Object
+        MustOverride Function Copy() As Object Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Copy
 
         Friend Function getModulHoehe_m(p_Hochkant As Boolean) As Decimal
             ' Without a module every size is 0, and so is the height used by getHakenProQm.

@@ -162,7 +162,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
         ''' 0.03 m is used when no end clamp matches the module. Otherwise the clamp's module
         ''' distance in mm is converted to m.
         ''' </summary>
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 If Me.getEndKlemme(Me.Modul) Is Nothing Then Return 0.03D
                 Dim Hakenabstand As Decimal = Me.getEndKlemme(Me.Modul).AbstandPVModule_mm / 1000
@@ -171,7 +171,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return Me.getHakenProQm()
             End Get

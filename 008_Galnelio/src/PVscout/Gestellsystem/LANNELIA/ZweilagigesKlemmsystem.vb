@@ -83,7 +83,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 		''' <summary>
 		''' Endklemmabstand
 		''' </summary>
-		Public ReadOnly Property EndklemmAbstand_m As Decimal
+		Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
 
 			Get
 
@@ -101,7 +101,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 		''' <summary>
 		''' Anzahl der Haken pro Quadratmeter
 		''' </summary>
-		Public ReadOnly Property HakenProQm As Decimal
+		Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
 			Get
 
 				' The hook density is estimated on a fictitious 100 x 100 portrait field, so edge
@@ -211,7 +211,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 		''' <summary>
 		''' Platzhalter um Kürzungsmaß der Schienen zu bestimmen
 		''' </summary>
-		Public ReadOnly Property Toleranz_m As Decimal
+		Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.Toleranz_m
 			Get
 
 				Return c_TOLERANZ_M

@@ -155,7 +155,7 @@ Partial Public Class EinlagigesKlemmsystem
         End Get
     End Property
 
-    ReadOnly Property EndklemmAbstand_m() As Decimal
+    ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             'Bei Kleinverbrauchern nicht in Artikeltabelle vorhanden
             If getEndKlemme(Modul) Is Nothing Then Return 0.03@
@@ -163,7 +163,7 @@ Partial Public Class EinlagigesKlemmsystem
         End Get
     End Property
 
-    ReadOnly Property HakenProQm() As Decimal
+    ReadOnly Property HakenProQm() As Decimal Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Return getHakenProQm()
         End Get

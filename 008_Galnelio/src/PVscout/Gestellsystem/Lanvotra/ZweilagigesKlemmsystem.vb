@@ -75,7 +75,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Set
     End Property
 
-    Public ReadOnly Property EndklemmAbstand_m As Decimal
+    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
         Get
             ' Falls back to 33 mm when the module has no matching end clamp.
             If getEndKlemme(Modul) Is Nothing Then Return c_ENDKLEMMABSTAND_M
@@ -92,7 +92,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Set
     End Property
 
-    Public ReadOnly Property HakenProQm() As Decimal
+    Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
         Get
             ' The field is always laid out in portrait, so the density does not depend on the
             ' orientation actually chosen.

@@ -118,6 +118,25 @@ Namespace PVscout.Gestellsystem.Minovio
             End Get
         End Property
 
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
 
         ''' <summary> Standard-Mindestabstand von Module-Rand zu Module-Rand. </summary>
         Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
@@ -232,7 +251,7 @@ Namespace PVscout.Gestellsystem.Minovio
             Return l_Stueckliste
         End Function
 
-        Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+        Public Function getHakenProQm() As Decimal
             Dim l_Haken As Double = 0.0
             Return l_Haken
         End Function

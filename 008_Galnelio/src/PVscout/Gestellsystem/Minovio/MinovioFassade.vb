@@ -158,7 +158,7 @@ Namespace PVscout.Gestellsystem.Minovio
                 ' The tilt shortens only the height, by the cosine of the angle; the width stays
                 ' the same. A 1.65 m high module at 30° takes 1.65 × 0.866 ≈ 1.43 m, at 0° the
                 ' full 1.65 m.
-                Return New SizeF(getModulBreite_m(p_Hochkant), getModulHoehe_m(p_Hochkant) * Math.Cos(Aufstaenderungswinkel_Grad * Math.PI / 180))
+                Return New SizeF(getModulBreite_m(p_Hochkant), getModulHoehe_m(p_Hochkant) * System.Math.Cos(Aufstaenderungswinkel_Grad * System.Math.PI / 180))
             End Get
         End Property
 
@@ -204,7 +204,7 @@ Namespace PVscout.Gestellsystem.Minovio
             ' element name the reader looks for.
             MyBase.WriteXml(writer)
 
-            writer.WriteElementString("Aufstaenderungswinkel_Grad", Xml.XmlConvert.ToString(m_AufstaenderungsWinkel))
+            writer.WriteElementString("Aufstaenderungswinkel_Grad", System.Xml.XmlConvert.ToString(m_AufstaenderungsWinkel))
 
         End Sub
 

@@ -56,7 +56,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 
         Public Property Klemmsystem() As Klemmsystem
 
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
             Get
                 ' Without an end clamp for the module, a fixed 33 mm is used. Otherwise the
                 ' clamp's gap is converted from mm to m.
@@ -72,7 +72,7 @@ Namespace PVscout.Gestellsystem.MiveTro
         ''' </summary>
         Public Property TrapezAktiv() As Boolean
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
             Get
                 Dim hakenbreite As Integer
                 Dim hakenanzahl As Integer

@@ -183,7 +183,7 @@ Partial Public Class Mach1SuedAufstaenderung
     End Function
 
 #Region "Position Klemmen"
-    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.ILinienverbautesGestellsystem.EndklemmAbstand_m
+    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             Return 0
         End Get
@@ -195,7 +195,7 @@ Partial Public Class Mach1SuedAufstaenderung
             Return 99999
         End Get
     End Property
-    Public ReadOnly Property HakenProQm() As Decimal
+    Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Return 0
         End Get
@@ -220,7 +220,7 @@ Partial Public Class Mach1SuedAufstaenderung
             Return 0.1
         End Get
     End Property
-    Public ReadOnly Property Toleranz_m() As Decimal
+    Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
         Get
             Return 0.001
         End Get

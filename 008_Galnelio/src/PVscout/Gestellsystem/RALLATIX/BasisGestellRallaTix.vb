@@ -168,6 +168,25 @@ Public MustInherit Class BasisGestellRallaTix
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+    ''' </summary>
+    Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+        Get
+            Return CInt(Me.Aufstaenderungswinkel_Grad)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+    ''' </summary>
+    Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+        Get
+            If Me.Modul Is Nothing Then Return 0
+            Return CDbl(Me.getModulHoehe_m(True)) * 1000
+        End Get
+    End Property
+
     'Für die Darstellung im CAD
     Public Overridable ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As SizeF Implements IGestellsystem.ModulAbmessungEffektiv_m
         Get
@@ -190,7 +209,7 @@ Public MustInherit Class BasisGestellRallaTix
     End Property
 
 
-    Public ReadOnly Property ist1zu100Durchbiegung() As Boolean Implements IGestellsystem.ist1zu100Durchbiegung
+    Public ReadOnly Property ist1zu100Durchbiegung() As Boolean
         Get
             ' Needs Modul to be set. Every frame type except frameless counts as 1:100 deflection.
             Return Me.Modul.ModulRahmen <> Galnelio.Typ.PVModulrahmen.RAHMENLOS
@@ -625,7 +644,7 @@ Public MustInherit Class BasisGestellRallaTix
     End Function
 
 
-    Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+    Public Function getHakenProQm() As Decimal
         Dim l_HakenProQm As Double
         ' Returns 0 when there is no fastener, no load table, or a table with no values. Callers
         ' cannot tell these cases apart from a real zero.

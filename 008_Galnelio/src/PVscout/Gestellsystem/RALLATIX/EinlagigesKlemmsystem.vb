@@ -169,14 +169,14 @@ Namespace PVscout.Gestellsystem.RALLATIX
 		End Property
 
 
-		Public ReadOnly Property EndklemmAbstand_m() As Decimal
+		Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
 			Get
 				If Me.getEndKlemme(Me.Modul) Is Nothing Then Return 0.03
 				Return Me.getEndKlemme(Me.Modul).AbstandPVModule_mm / 1000
 			End Get
 		End Property
 
-		Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IMontagehilfsmittel.HakenProQm
+		Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
 			Get
 				Return Me.getHakenProQm
 			End Get

@@ -68,7 +68,7 @@ Partial Public Class ZweilagigesKlemmsystem
         End Set
     End Property
 
-    Public ReadOnly Property EndklemmAbstand_m As Decimal
+    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IZweidimensionalesGestell.EndklemmAbstand_m
         Get
             ' Without an end clamp for the module the gap falls back to 33 mm. Otherwise the
             ' clamp's gap in mm is converted to metres.
@@ -84,7 +84,7 @@ Partial Public Class ZweilagigesKlemmsystem
     ''' 1.7 + 99 * 0.01 = 170.99 m. The cantilever is 0.51 m at each end, so the hooks along that
     ''' side are ceil((170.99 - 1.02) / maxD).
     ''' </summary>
-    Public ReadOnly Property HakenProQm As Decimal
+    Public ReadOnly Property HakenProQm As Decimal Implements IZweidimensionalesGestell.HakenProQm
         Get
             Dim returnvalue As Decimal
             Dim anzahlModule As Integer = 100
@@ -147,14 +147,14 @@ Partial Public Class ZweilagigesKlemmsystem
         End Get
     End Property
 
-    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements IEindimensionalesGestell.SchienenbreiteEindimensional_m
+    Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements IZweidimensionalesGestell.SchienenbreiteEindimensional_m
 
         Get
             Return 0.1D
         End Get
     End Property
 
-    Public ReadOnly Property Toleranz_m As Decimal
+    Public ReadOnly Property Toleranz_m As Decimal Implements IZweidimensionalesGestell.Toleranz_m
         Get
             Return c_TOLERANZ_M
         End Get

@@ -353,6 +353,25 @@ Namespace PVscout.Gestellsystem.SelraRio
         End Property
 
         ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Gibt einen Abstand von Modulspitze zu Modulspitze in m zurück. Zur Verschattungsberechnung.
         ''' </summary>
         ''' <param name="p_Hochkant">Sind die Module hochkant montiert.</param>

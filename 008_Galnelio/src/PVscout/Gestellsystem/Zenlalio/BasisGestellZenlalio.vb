@@ -191,6 +191,25 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
         Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
             Get
                 Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
@@ -496,7 +515,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
         ''' Returns 0 when there is no hook, no entry for the material, or an empty value table. The
         ''' table lookup always uses the portrait module height, whatever the mounting orientation.
         ''' </summary>
-        Public Overridable Function getHakenProQm(p_MaterialArt As Galnelio.Typ.Materialart) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getHakenProQm
+        Public Overridable Function getHakenProQm(p_MaterialArt As Galnelio.Typ.Materialart) As Decimal
             Select Case True
                 Case Me.Befestigungsmittel Is Nothing
                     Return 0
@@ -586,7 +605,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
         ''' Ground snow load × 0.8 × module area. Example: 0.85 kN/m² × 0.8 × 1.7 m² = 1.156 kN.
         ''' Requires Modul to be set.
         ''' </summary>
-        Public Function getSchneelastProModul() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getSchneelastProModul
+        Public Function getSchneelastProModul() As Decimal
             Return Me.SchneelastAmBoden_kN_pro_m2 * 0.8 * Me.Modul.Flaeche_qm
         End Function
 
@@ -614,7 +633,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             Return 18
         End Function
 
-        Public MustOverride Function Copy() As Object Implements System.ICloneable.Clone
+        Public MustOverride Function Copy() As Object Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Copy
 
 
 #Region "Wind- und Schneelasten"

@@ -164,7 +164,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 ' Falls back to 0.03 m when the module has no matching end clamp.
                 Dim ekAbstand As Decimal = c_ENDKLEMMABSTAND_M
@@ -175,7 +175,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As [Decimal]
+        Public ReadOnly Property HakenProQm() As [Decimal] Implements IEindimensionalesGestellsystem.HakenProQm
             Get
                 ' The hook count per square metre depends on the material kind currently set.
                 Return Me.getHakenProQm(MaterialArt)

@@ -352,7 +352,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
       End Property
 
       Public Overrides ReadOnly Property VertikalAbstand_m(p_Hochkant As Boolean) As Decimal _
-         Implements IEindimensionalesGestellsystem.VerschattungsfreierAbstand_m
+         Implements IEindimensionalesGestellsystem.VertikalAbstand_m
          Get
             ' The row gap is the middle clamp's module spacing converted from mm to m, so 20 mm
             ' gives 0.02. When no middle clamp is found, 0.02 m is used.

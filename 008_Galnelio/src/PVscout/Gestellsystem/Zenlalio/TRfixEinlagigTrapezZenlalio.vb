@@ -158,7 +158,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 End If
             End Get
         End Property
-        Public ReadOnly Property EndklemmAbstand_m As Decimal
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 ' Without an end clamp the end clamp distance falls back to 0.03 m.
                 If Me.getEndKlemme(Me.Modul) Is Nothing Then Return 0.03D
@@ -168,7 +168,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 End If
             End Get
         End Property
-        Public ReadOnly Property HakenProQm As Decimal
+        Public ReadOnly Property HakenProQm As Decimal Implements IEindimensionalesGestellsystem.HakenProQm
             Get
                 ' Uses the current material type. getHakenProQm returns 0 when no table applies.
                 Return Me.getHakenProQm(Me.MaterialArt)

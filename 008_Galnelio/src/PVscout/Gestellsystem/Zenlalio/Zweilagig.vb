@@ -80,7 +80,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Set
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m As Decimal
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IZweidimensionalesGestell.EndklemmAbstand_m
             Get
                 ' Without an end clamp for the module the gap falls back to 33 mm. A clamp with
                 ' AbstandPVModule_mm = 40 gives 0.04 m.
@@ -150,7 +150,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m As Decimal
+        Public ReadOnly Property Toleranz_m As Decimal Implements IZweidimensionalesGestell.Toleranz_m
             Get
                 Return c_TOLERANZ_M
             End Get
@@ -242,7 +242,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
 #End Region
 
 #Region "Computed Properties"
-        Public ReadOnly Property HakenProQm As Decimal
+        Public ReadOnly Property HakenProQm As Decimal Implements IZweidimensionalesGestell.HakenProQm
             Get
                 ' Density is taken from a fixed sample field of 100 by 100 upright modules. With L
                 ' = 1700 mm and a 10 mm gap the height is 170 + 99 * 0.01 = 170.99 m.

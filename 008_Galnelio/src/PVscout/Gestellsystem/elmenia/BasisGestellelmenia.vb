@@ -235,6 +235,25 @@ Namespace PVscout.Gestellsystem.elmenia
         End Property
 
         ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
+        ''' <summary>
         ''' The same 0.33 m minimum applies horizontally and vertically.
         ''' </summary>
         Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
@@ -531,7 +550,7 @@ Namespace PVscout.Gestellsystem.elmenia
         ''' pitch, upright module height, wind pressure and ground snow. A missing fastener, table
         ''' or value list gives 0.
         ''' </summary>
-        Public Overridable Function getHakenProQm(p_MaterialArt As Galnelio.Typ.Materialart) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getHakenProQm
+        Public Overridable Function getHakenProQm(p_MaterialArt As Galnelio.Typ.Materialart) As Decimal
 
             Dim l_Hakenanzahl As Double = 0
 
@@ -662,8 +681,7 @@ Namespace PVscout.Gestellsystem.elmenia
         ''' reading. Overrides handle their own elements and fall back to this method. Returning
         ''' False tells ReadXml that the element was not consumed.
         ''' </summary>
-        Public Overridable Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean _
-            Implements Galnelio.Interface.Gestellsystem.IGestellsystem.ReadXmlSelect
+        Public Overridable Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
             Dim ElementName As String
             Dim Typ As Type
             Dim newHaken As Haken
@@ -1107,7 +1125,7 @@ Namespace PVscout.Gestellsystem.elmenia
         '''<param name="p_VerfeinerungGk">Gelaendekategorieverfeinerung</param>
         ''' <returns>Horizontalkraft in kN</returns>
         ''' <remarks></remarks>
-        Public Overridable Function getHorizontallastAufModulUeberall(ByVal p_GebaeudeHoehe As Double, ByVal p_Windlastzone As Windlastzone, ByVal p_Gelaendekategorie As Gelaendekategorie, ByVal p_VerfeinerungGk As GelaendekategorieVerfeinerung) As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getHorizontallastAufModulUeberall
+        Public Overridable Function getHorizontallastAufModulUeberall(ByVal p_GebaeudeHoehe As Double, ByVal p_Windlastzone As Windlastzone, ByVal p_Gelaendekategorie As Gelaendekategorie, ByVal p_VerfeinerungGk As GelaendekategorieVerfeinerung) As Double
 
             ' Horizontal force = gust pressure × module area × friction coefficient. Example:
             ' 0.819 kN/m² × 1.7 m² × 0.02 = 0.028 kN. Modul must be set.
@@ -1117,7 +1135,7 @@ Namespace PVscout.Gestellsystem.elmenia
 
         End Function
 
-        Public Function getSchneelastProModul() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getSchneelastProModul
+        Public Function getSchneelastProModul() As Decimal
 
             ' Ground snow × 0.8 × module area. Example: 0.85 kN/m² × 0.8 × 1.7 m² = 1.156 kN.
             ' Modul must be set.

@@ -62,7 +62,7 @@ Partial Public Class Einlagig
         End Set
     End Property
     Private m_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
-    Public Property Dachkonstruktion() As Galnelio.Typ.Dachkonstruktion Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Dachkonstruktion
+    Public Property Dachkonstruktion() As Galnelio.Typ.Dachkonstruktion
         Get
             Return m_Dachkonstruktion
         End Get
@@ -71,7 +71,7 @@ Partial Public Class Einlagig
         End Set
     End Property
     Private m_TrapezAktiv As Boolean
-    Public Property TrapezAktiv() As Boolean Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.TrapezAktiv
+    Public Property TrapezAktiv() As Boolean
         Get
             Return m_TrapezAktiv
         End Get
@@ -83,7 +83,7 @@ Partial Public Class Einlagig
     ''' <summary>
     ''' Die Dacheindeckung eingeben
     ''' </summary>
-    Public Property Dacheindeckung() As Galnelio.Typ.Dacheindeckung Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Dacheindeckung
+    Public Property Dacheindeckung() As Galnelio.Typ.Dacheindeckung
         Get
             Return m_Dacheindeckung
         End Get
@@ -98,7 +98,7 @@ Partial Public Class Einlagig
     ''' <value>Welche Klemmen müssen auch am GKAbschluss eingesetzt werden</value>
     ''' <remarks>Einsatz wenn zu den Standardmontagearten noch sonderfälle auftreten, 
     ''' bspw. mehr Mittelklemmen nötig, wenn kein Endabschluss ist</remarks>
-    Public Property GestellBelegung() As Galnelio.Typ.GestellBelegung Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.GestellBelegung
+    Public Property GestellBelegung() As Galnelio.Typ.GestellBelegung
         Get
             Return m_gestellBelegung
         End Get
@@ -202,7 +202,7 @@ Partial Public Class Einlagig
     ''' <summary>
     ''' Der Klemmenabstand
     ''' </summary>
-    Public ReadOnly Property EndklemmAbstand_m() As Decimal
+    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             ' Uses 0.03 m when the module has no end clamp; otherwise the clamp's gap, converted
             ' from mm to m.
@@ -217,7 +217,7 @@ Partial Public Class Einlagig
         End Get
     End Property
 
-    Public ReadOnly Property HakenProQm() As Decimal
+    Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Return 1
         End Get
@@ -276,7 +276,7 @@ Partial Public Class Einlagig
         End Get
     End Property
 
-    Public ReadOnly Property Toleranz_m() As Decimal
+    Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
         Get
             Return 0
         End Get

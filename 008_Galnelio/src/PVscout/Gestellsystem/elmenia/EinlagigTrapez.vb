@@ -160,7 +160,7 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property EndklemmAbstand_m As Decimal
+    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
 
         Get
             If Me.getEndKlemme(Me.Modul) Is Nothing Then
@@ -172,7 +172,7 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property HakenProQm As Decimal
+    Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Return 1
         End Get
@@ -208,7 +208,7 @@ Partial Public Class EinlagigTrapez
         End Get
     End Property
 
-    Public ReadOnly Property Toleranz_m As Decimal
+    Public ReadOnly Property Toleranz_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
         Get
             Return 0
         End Get

@@ -36,7 +36,7 @@ Partial Public Class Zweilagig
     Private Const c_MIN_SCHIENENLAENGE_M As Decimal = 0.3D
     Private Const c_TOLERANZ_M As Decimal = 0D
 
-    Public Property ModulTraegerschienentyp As Global.elmenia.Typ.Schienentyp Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.ModulTraegerschienentyp
+    Public Property ModulTraegerschienentyp As Global.elmenia.Typ.Schienentyp
         Get
             Return m_ModulTraegerschienentyp
         End Get
@@ -46,7 +46,7 @@ Partial Public Class Zweilagig
     End Property
     Private m_ModulTraegerschienentyp As Global.elmenia.Typ.Schienentyp
 
-    Public Property GrundTraegerschienentyp As Global.elmenia.Typ.Schienentyp Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.GrundTraegerschienentyp
+    Public Property GrundTraegerschienentyp As Global.elmenia.Typ.Schienentyp
         Get
             Return m_GrundTraegerschienentyp
         End Get
@@ -56,7 +56,7 @@ Partial Public Class Zweilagig
     End Property
     Private m_GrundTraegerschienentyp As Global.elmenia.Typ.Schienentyp
 
-    Public Property Dachkonstruktion As Galnelio.Typ.Dachkonstruktion Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.Dachkonstruktion
+    Public Property Dachkonstruktion As Galnelio.Typ.Dachkonstruktion
         Get
             Return m_Dachkonstruktion
         End Get

@@ -135,10 +135,29 @@ Namespace PVscout.Gestellsystem.welvinex
         End Property
 
         ''' <summary> Aufständerungswinkel der Module gegenüber der Dacheindeckung, wird aber hier nicht verwendet.        
-        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad As Decimal Implements IGestellsystem.Aufständerungswinkel_Grad
+        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad As Decimal Implements IGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 ' Modules lie parallel to the roof, so there is no tilt angle.
                 Return Decimal.Zero
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
             End Get
         End Property
 

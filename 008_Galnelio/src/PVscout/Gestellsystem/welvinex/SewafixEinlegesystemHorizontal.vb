@@ -129,12 +129,12 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return c_MITTELKLEMMASTAND_M
             End Get
         End Property
-        Public ReadOnly Property EndklemmAbstand_m As Decimal
+        Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IZweidimensionalesGestell.EndklemmAbstand_m
             Get
                 Return c_ENDKLEMMABSTAND_M
             End Get
         End Property
-        Public ReadOnly Property HakenProQm As Decimal
+        Public ReadOnly Property HakenProQm As Decimal Implements IZweidimensionalesGestell.HakenProQm
             Get
                 Return Me.getHakenProQm()
             End Get
@@ -169,7 +169,7 @@ Namespace PVscout.Gestellsystem.welvinex
                 Return c_SCHIENENBREITEEINDIMENSIONAL
             End Get
         End Property
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandErsteDimension_m, GestellInterface.MaximalerBefestigungsMittelabstandErsteDimension_m
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The result is looked up afresh on every read from the tilt, the module height
                 ' for the given orientation, wind pressure and ground snow load, so changing any
@@ -190,7 +190,7 @@ Namespace PVscout.Gestellsystem.welvinex
         ''' <summary>
         ''' Die maximale Schienenlänge dieses Gestells in Metern.
         ''' </summary>
-        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements GestellInterface.MaximaleSchienenlaenge_m
+        Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal Implements IZweidimensionalesGestell.MaximaleSchienenlaenge_m
             Get
                 Return 20
             End Get
@@ -198,12 +198,12 @@ Namespace PVscout.Gestellsystem.welvinex
 #End Region
 
 #Region " Konstanten "
-        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements GestellInterface.SchienenbreiteEindimensional_m
+        Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal Implements IZweidimensionalesGestell.SchienenbreiteEindimensional_m
             Get
                 Return c_SCHIENENBREITEEINDIMENSIONAL
             End Get
         End Property
-        Public ReadOnly Property Toleranz_m As Decimal Implements GestellInterface.Toleranz_m
+        Public ReadOnly Property Toleranz_m As Decimal Implements IZweidimensionalesGestell.Toleranz_m
             Get
                 Return c_TOLERANZ_M
             End Get

@@ -195,6 +195,25 @@ Namespace PVscout.Gestellsystem.Lanvotra
             End Get
         End Property
 
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
         ' ##############################################################################################################################################################################################
         ' ##
         Public MustOverride ReadOnly Property MinimaleFelddimension_m As System.Drawing.SizeF Implements IGestellsystem.MinimaleFelddimension_m
@@ -685,7 +704,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+        Public Function getHakenProQm() As Decimal
             ' Without a hook, a statics table or table values, the result is 0 hooks per square
             ' metre.
             Dim hakenProQm As Double = 0

@@ -75,7 +75,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		Public MustOverride ReadOnly Property MinimaleFelddimension_m() As System.Drawing.SizeF Implements IGestellsystem.MinimaleFelddimension_m
 		Public MustOverride ReadOnly Property IModulfeld() As Galnelio.Interface.Gestellsystem.IModulfeld Implements IGestellsystem.IModulfeld
 
-		Public MustOverride Function Copy() As Object
+		Public MustOverride Function Copy() As Object Implements IGestellsystem.Copy
 
 		Public Property Befestigungsmittel() As Haken
 			Get
@@ -180,6 +180,25 @@ Namespace PVscout.Gestellsystem.MiveTro
 		Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As Decimal Implements IGestellsystem.Aufstaenderungswinkel_Grad
 			Get
 				Return 0
+			End Get
+		End Property
+
+		''' <summary>
+		''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+		''' </summary>
+		Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+			Get
+				Return CInt(Me.Aufstaenderungswinkel_Grad)
+			End Get
+		End Property
+
+		''' <summary>
+		''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+		''' </summary>
+		Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+			Get
+				If Me.Modul Is Nothing Then Return 0
+				Return CDbl(Me.getModulHoehe_m(True)) * 1000
 			End Get
 		End Property
 
@@ -611,7 +630,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 		''' zurueckgegeben werden und die reader-pointer-position darf nicht veraendert
 		''' werden (also nicht reader.read() ausgefuehrt werden)
 		''' </remarks>
-		Public Overridable Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean Implements IGestellsystem.ReadXmlSelect
+		Public Overridable Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
 			Dim bmType As Type
 			Dim bm As Haken
 			Dim bmName As String
