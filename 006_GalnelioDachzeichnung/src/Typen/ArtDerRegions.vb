@@ -51,4 +51,6 @@ Public Enum ArtDerRegions
     ZoneGflachDachAlle
     ZoneRandFlachDachEinFuenftelGebaeudeHoehe
     ZoneOutOfRoof
+    Traeger
+    Quertraeger
 End Enum

@@ -52,7 +52,7 @@ Namespace Calnovia.Artikel
             p_writer.WriteElementString("Schnitt1EAussen_mm", m_Schnitt1EAussen_mm.ToLocaleUniversalString)
             ' Enum.GetName returns Nothing for a value that is not a defined member, and the
             ' element is then written empty.
-            p_writer.WriteElementString("KlickTopVariante", [Enum].GetName(GetType(Variante), m_KlickTopVariante))
+            p_writer.WriteElementString("KlickTopVariante", System.[Enum].GetName(GetType(Variante), m_KlickTopVariante))
             ' An article number of Nothing likewise yields an empty element, not a missing one.
             p_writer.WriteElementString("KlickTopArtikelnummer", m_KlickTopArtikelnummer)
             p_writer.WriteElementString("Trapzeblechhalter_a_mm", m_Trapzeblechhalter_a_mm.ToLocaleUniversalString)

@@ -117,7 +117,7 @@ Namespace PVscout.BaseGestellsystem
                                                       ' The parse is case-sensitive and must match an enum
                                                       ' member name. An unknown name throws and ends the
                                                       ' whole read.
-                                                      Me.m_UnterstuetzterModultyp = CType([Enum].Parse(Me.m_UnterstuetzterModultyp.GetType(), reader.ReadElementContentAsString()), ModulTyp)
+                                                      Me.m_UnterstuetzterModultyp = CType(System.[Enum].Parse(Me.m_UnterstuetzterModultyp.GetType(), reader.ReadElementContentAsString()), ModulTyp)
 
                                                 Case Utils.Gestellsystem.ucXGestellsystem
                                                       ' The attribute holds the assembly-qualified name

@@ -262,9 +262,9 @@ Namespace PVscout.Dachzeichnung
                                         pvDachpunkt.ReadXml(p_reader)
                                         If (pvDachpunkt IsNot Nothing) Then
                                             ' Only the converted Galnelio object is stored. A
-                                            ' Dachpunkt whose ToNetzElement result is Nothing, or
+                                            ' Dachpunkt whose converted result is Nothing, or
                                             ' is not a RoofPoint, is dropped silently.
-                                            dachpunkt = CType(pvDachpunkt.ToNetzElement(), Galnelio.Dachzeichnung.Data.RoofPoint)
+                                            dachpunkt = CType(pvDachpunkt.wandleAltenDachEckpunktInDZDLLDachEckpunkt(), Galnelio.Dachzeichnung.Data.RoofPoint)
                                             If (dachpunkt IsNot Nothing) Then
                                                 ListeDachEckpunkte.Add(dachpunkt)
                                             End If
@@ -297,7 +297,7 @@ Namespace PVscout.Dachzeichnung
                                         pvModul = New WelroNo.Dachzeichnung.Data.PVModul
                                         pvModul.ReadXml(p_reader)
                                         If (pvModul IsNot Nothing) Then
-                                            modul = CType(pvModul.ToNetzElement(), Galnelio.Dachzeichnung.Data.PVModul)
+                                            modul = CType(pvModul.wandleAltePVModuleInDZDLLPVModule(), Galnelio.Dachzeichnung.Data.PVModul)
                                             If (modul IsNot Nothing) Then
                                                 ListePVModule.Add(modul)
                                             End If
@@ -328,7 +328,7 @@ Namespace PVscout.Dachzeichnung
                                         pvModulfeld = New WelroNo.Dachzeichnung.Data.Modulfield
                                         pvModulfeld.ReadXml(p_reader)
                                         If (pvModulfeld IsNot Nothing) Then
-                                            modulfeld = CType(pvModulfeld.ToNetzElement(), Galnelio.Dachzeichnung.Data.Modulfield)
+                                            modulfeld = CType(pvModulfeld.wandleAlteModulfelderInDZDLLModulfelder(), Galnelio.Dachzeichnung.Data.Modulfield)
                                             If (modulfeld IsNot Nothing) Then
                                                 ListeModulfelder.Add(modulfeld)
                                             End If
@@ -364,7 +364,7 @@ Namespace PVscout.Dachzeichnung
                                         sparre = New WelroNo.Dachzeichnung.Data.Rafter
                                         sparre.ReadXml(p_reader)
                                         If (sparre IsNot Nothing) Then
-                                            sparrenKonstruktion = CType(sparre.ToNetzElement(), Galnelio.Dachzeichnung.Data.Dachkonstruktion)
+                                            sparrenKonstruktion = CType(sparre.wandleAlteSparrenInDZDLLDachkonstruktion(), Galnelio.Dachzeichnung.Data.Dachkonstruktion)
                                             If (sparrenKonstruktion IsNot Nothing) Then
                                                 ListeDachkonstruktion.Add(sparrenKonstruktion)
                                             End If
@@ -399,7 +399,7 @@ Namespace PVscout.Dachzeichnung
                                         pfette = New WelroNo.Dachzeichnung.Data.Roofbeam
                                         pfette.ReadXml(p_reader)
                                         If (pfette IsNot Nothing) Then
-                                            pfettenKonstruktion = CType(pfette.ToNetzElement(), Galnelio.Dachzeichnung.Data.Dachkonstruktion)
+                                            pfettenKonstruktion = CType(pfette.wandleAltePfettenInDZDLLDachkonstruktion(), Galnelio.Dachzeichnung.Data.Dachkonstruktion)
                                             If (pfettenKonstruktion IsNot Nothing) Then
                                                 ListeDachkonstruktion.Add(pfettenKonstruktion)
                                             End If
@@ -436,7 +436,7 @@ Namespace PVscout.Dachzeichnung
                                         pvSchiene = New WelroNo.Dachzeichnung.Data.Rail
                                         pvSchiene.ReadXml(p_reader)
                                         If (pvSchiene IsNot Nothing) Then
-                                            schiene = CType(pvSchiene.ToNetzElement(), Galnelio.Dachzeichnung.Data.Rail)
+                                            schiene = CType(pvSchiene.wandleAlteSchienenInDZDLLSchienen(), Galnelio.Dachzeichnung.Data.Rail)
                                             If (schiene IsNot Nothing) Then
                                                 ListeSchienen.Add(schiene)
                                             End If
@@ -472,7 +472,7 @@ Namespace PVscout.Dachzeichnung
                                         cachekante = New WelroNo.Dachzeichnung.Data.CrossRail
                                         cachekante.ReadXml(p_reader)
                                         If (cachekante IsNot Nothing) Then
-                                            kantenSchiene = CType(cachekante.ToNetzElement(), Galnelio.Dachzeichnung.Data.Rail)
+                                            kantenSchiene = CType(cachekante.wandleAlteQuerSchienenInDZDLLSchienen(), Galnelio.Dachzeichnung.Data.Rail)
                                             If (kantenSchiene IsNot Nothing) Then
                                                 ListeSchienen.Add(kantenSchiene)
                                             End If
@@ -507,7 +507,7 @@ Namespace PVscout.Dachzeichnung
                                             ' Dachneigung. Dachneigung must therefore be read
                                             ' before Dachobjekte, or the conversion uses the value
                                             ' held at that time.
-                                            neuesDachobjekt = CType(stoerObjekt.ToNetzElement(Me.Dachneigung), Galnelio.Dachzeichnung.Data.Dachobjekt)
+                                            neuesDachobjekt = CType(stoerObjekt.wandleAlteStoerobjekteInDZDLLDachObjekte(Me.Dachneigung), Galnelio.Dachzeichnung.Data.Dachobjekt)
                                             If (neuesDachobjekt IsNot Nothing) Then
                                                 ListeDachobjekte.Add(neuesDachobjekt)
                                             End If
@@ -539,7 +539,7 @@ Namespace PVscout.Dachzeichnung
                                         dcRafterpoint = New WelroNo.Dachzeichnung.Data.RafterPoint
                                         dcRafterpoint.ReadXml(p_reader)
                                         If (dcRafterpoint IsNot Nothing) Then
-                                            dcDachhaken = CType(dcRafterpoint.ToNetzElement(), Galnelio.Dachzeichnung.Data.RafterPoint)
+                                            dcDachhaken = CType(dcRafterpoint.wandleAlteDachhakenInDZDLLBFM(), Galnelio.Dachzeichnung.Data.RafterPoint)
                                             If (dcDachhaken IsNot Nothing) Then
                                                 ListeDachhaken.Add(dcDachhaken)
                                             End If

@@ -4,7 +4,7 @@ Namespace Galnelio.Interface.Statik
     ''' Ein Teil, mit dem das Gestell am Dach befestigt wird (Haken, Klemme, Platte, Stockschraube).
     ''' </summary>
     Public Interface IDachbefestigung
-        Inherits IEquatable(Of IDachbefestigung)
+        Inherits IEquatable(Of IDachbefestigung), System.Xml.Serialization.IXmlSerializable
 
         Function istPlatte() As Boolean
         Function istStockSchraube() As Boolean

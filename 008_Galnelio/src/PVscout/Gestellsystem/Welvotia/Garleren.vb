@@ -98,14 +98,14 @@ Namespace PVscout.Gestellsystem.Welvotia
             m_GarlerenVarianteModulOhneRahmen = p_GarlerenVarianteModulOhneRahmen
         End Sub
 
-        ReadOnly Property Buegellimit_N As Double Implements IEindimensionalesGestellsystem.Buegellimit_N
+        ReadOnly Property Buegellimit_N As Double
             Get
                 ' This clamp load limit is fixed and does not depend on any setting.
                 Return 481.0
             End Get
         End Property
 
-        Public Overridable Property Modul As PVModul Implements IEindimensionalesGestellsystem.Modul
+        Public Overridable Property Modul As PVModul
             Get
                 Return m_Modul
             End Get
@@ -114,7 +114,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property Winddruck_kN_pro_m2 As Decimal Implements IEindimensionalesGestellsystem.Winddruck_kN_pro_m2
+        Public Property Winddruck_kN_pro_m2 As Decimal
             Get
                 Return m_Winddruck_kN_pro_m2
             End Get
@@ -123,7 +123,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property SchneelastAmBoden_kN_pro_m2 As Decimal Implements IEindimensionalesGestellsystem.SchneelastAmBoden_kN_pro_m2
+        Public Property SchneelastAmBoden_kN_pro_m2 As Decimal
             Get
                 Return m_SchneelastAmBoden_kN_pro_m2
             End Get
@@ -150,7 +150,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' <summary>
         ''' Dachneigung in Grad
         ''' </summary>
-        Public Property Dachneigung_Grad As Decimal Implements IEindimensionalesGestellsystem.Dachneigung_Grad
+        Public Property Dachneigung_Grad As Decimal
             Get
                 Return m_Dachneigung_Grad
             End Get
@@ -159,7 +159,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property Verblechung As Boolean Implements IEindimensionalesGestellsystem.Verblechung
+        Public Property Verblechung As Boolean
             Get
                 Return m_Verblechung
             End Get
@@ -168,7 +168,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property Traufschuerze As Global.Welvotia.Typ.Traufschuerze Implements IEindimensionalesGestellsystem.Traufschuerze
+        Public Property Traufschuerze As Global.Welvotia.Typ.Traufschuerze
             Get
                 Return m_Traufschuerze
             End Get
@@ -177,7 +177,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property Ziegelhoehe_mm As Integer Implements IEindimensionalesGestellsystem.Ziegelhoehe_mm
+        Public Property Ziegelhoehe_mm As Integer
             Get
                 Return m_Ziegelhoehe_mm
             End Get
@@ -186,7 +186,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property Zuschnitt As Global.Welvotia.Typ.TraufSchuerzeZuschnitt Implements IEindimensionalesGestellsystem.Zuschnitt
+        Public Property Zuschnitt As Global.Welvotia.Typ.TraufSchuerzeZuschnitt
             Get
                 Return m_Zuschnitt
             End Get
@@ -195,7 +195,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property GlasDicke As Global.Welvotia.Typ.Glasdicke Implements IEindimensionalesGestellsystem.GlasDicke
+        Public Property GlasDicke As Global.Welvotia.Typ.Glasdicke
             Get
                 Return m_GlasDicke
             End Get
@@ -204,7 +204,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property GarlerenOberflaeche As Global.Welvotia.Typ.GarlerenOberflaeche Implements IEindimensionalesGestellsystem.GarlerenOberflaeche
+        Public Property GarlerenOberflaeche As Global.Welvotia.Typ.GarlerenOberflaeche
             Get
                 Return m_GarlerenOberflaeche
             End Get
@@ -213,7 +213,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property ManuelleanzahlModulbuegel As Boolean Implements IEindimensionalesGestellsystem.ManuelleanzahlModulbuegel
+        Public Property ManuelleanzahlModulbuegel As Boolean
             Get
                 Return m_ManuelleAnzahlModulbuegel
             End Get
@@ -222,7 +222,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property AnzahlNormal As Integer Implements IEindimensionalesGestellsystem.AnzahlNormal
+        Public Property AnzahlNormal As Integer
             Get
                 Return m_AnzahlNormal
             End Get
@@ -231,7 +231,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property AnzahlRand As Integer Implements IEindimensionalesGestellsystem.AnzahlRand
+        Public Property AnzahlRand As Integer
             Get
                 Return m_AnzahlRand
             End Get
@@ -240,7 +240,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property AnzahlEck As Integer Implements IEindimensionalesGestellsystem.AnzahlEck
+        Public Property AnzahlEck As Integer
             Get
                 Return m_AnzahlEck
             End Get
@@ -249,7 +249,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property TraufschuerzeDoppelt As Boolean Implements IEindimensionalesGestellsystem.TraufschuerzeDoppelt
+        Public Property TraufschuerzeDoppelt As Boolean
             Get
                 Return m_TraufschuerzeDoppelt
             End Get
@@ -263,7 +263,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' </summary>
         Public ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal _
             Implements _
-                Galnelio.Interface.Gestellsystem.IModulbreite.AbstandModulspitzeZuModulspitze
+                Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' The distance between module tips is the vertical gap of 0.001 m, in both
                 ' orientations.
@@ -275,9 +275,28 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Abstand der Modulaufständerung in Grad
         ''' </summary>
         Public ReadOnly Property Aufstaenderungswinkel_Grad As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.Aufstaenderung.Aufstaenderungswinkel_Grad
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 Return 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.ModulAbmessungEffektiv_m(True).Height) * 1000
             End Get
         End Property
 
@@ -285,7 +304,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Abmessung des Konstruktionsteiles, welches das Befestigungsmittel "durchdringt"
         ''' </summary>
         Public ReadOnly Property Befestigungsmittelabmessung_m As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IBefestigungsmittel.Befestigungsmittelabmessung_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Befestigungsmittelabmessung_m
             Get
                 Dim varSize As SizeF
                 varSize = New SizeF(0.1, 0.2)
@@ -297,7 +316,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Portrait laying is never offered, whatever the roof construction.
         ''' </summary>
         Public ReadOnly Property HochkantmontageMoeglich(ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean _
-            Implements Galnelio.Interface.Gestellsystem.IModulRichtung.HochkantmontageMoeglich
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HochkantmontageMoeglich
             Get
                 Return False
             End Get
@@ -307,7 +326,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Horizontalermontageabstand zwischen den Modulen bzw. Modulbuegeln in Metern
         ''' </summary>
         Public ReadOnly Property HorizontalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IVerlegerichtung.HorizontalAbstand_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HorizontalAbstand_m
             Get
                 ' The horizontal gap is 0.032 m in both orientations.
                 Return 0.032D
@@ -318,7 +337,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Maximale Dimension des Montagefeldes (Referenz: Bedarfsliste) in Metern
         ''' </summary>
         Public ReadOnly Property MaximaleFelddimension_m As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IMontagefeld.MaximaleFelddimension_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleFelddimension_m
             Get
                 ' The mounting field has no size limit in either direction.
                 Return New SizeF(Single.MaxValue, Single.MaxValue)
@@ -330,7 +349,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' </summary>
         Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m As Decimal _
             Implements _
-                Galnelio.Interface.Gestellsystem.IBefestigungsmittel.MindestBefestigungsmittelabstandHorizontal_m
+                Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
             Get
                 Return 0
             End Get
@@ -341,7 +360,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' </summary>
         Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m As Decimal _
             Implements _
-                Galnelio.Interface.Gestellsystem.IBefestigungsmittel.MindestBefestigungsmittelabstandVertikal_m
+                Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MindestBefestigungsmittelabstandVertikal_m
             Get
                 Return 0
             End Get
@@ -351,7 +370,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Minimale Dimension des Montagefeldes (Referenz: Bedarfsliste) in Metern
         ''' </summary>
         Public ReadOnly Property MinimaleFelddimension_m As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IMontagefeld.MinimaleFelddimension_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MinimaleFelddimension_m
             Get
                 Return New SizeF(0, 0)
             End Get
@@ -361,7 +380,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Abmessungen des Moduls nach Einbau in Gestellsystem.
         ''' </summary>
         Public ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IMontageschiene.ModulAbmessungEffektiv_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.ModulAbmessungEffektiv_m
             Get
                 ' Sizes are converted from mm to m. Portrait swaps width and height. For example,
                 ' a 1650 x 990 mm module laid landscape gives 1.65 x 0.99 m.
@@ -377,7 +396,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Montagevariante Hochkant
         ''' </summary>
         Public ReadOnly Property QuermontageMoeglich(ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean _
-            Implements Galnelio.Interface.Gestellsystem.IModulRichtung.QuermontageMoeglich
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.QuermontageMoeglich
             Get
                 ' Landscape laying is always offered, whatever the roof construction.
                 Return True
@@ -388,14 +407,14 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Vertikalermontageabstand zwischen den Modulen bzw. Modulbuegeln in Metern
         ''' </summary>
         Public ReadOnly Property VertikalAbstand_m(ByVal p_Hochkant As Boolean) As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IVerlegerichtung.VertikalAbstand_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.VertikalAbstand_m
             Get
                 Return 0.001D
             End Get
         End Property
 
         Public ReadOnly Property EndklemmAbstand_m As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IEinzelmodulbefestigungsbuegel.EndklemmAbstand_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return 0.025D
             End Get
@@ -405,7 +424,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Hakenbedarf / qm in Stk - abhängig von der Dachwerkskonstruktion
         ''' </summary>
         Public ReadOnly Property HakenProQm As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IHaken.HakenProQm
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
             End Get
         End Property
@@ -414,7 +433,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Maximale Ausladung in Metern
         ''' </summary>
         Public ReadOnly Property KragarmEindimensional_m As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IAuskragbar.KragarmEindimensional_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 Return Nothing
             End Get
@@ -423,7 +442,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         Public ReadOnly _
             Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal _
             Implements _
-                Galnelio.Interface.Gestellsystem.IBefestigungsmittel.MaximalerBefestigungsMittelabstandErsteDimension_m
+                Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
             End Get
         End Property
@@ -438,7 +457,7 @@ Namespace PVscout.Gestellsystem.Welvotia
                                                                                     ByVal p_DK_Vertikal As Boolean) _
             As Decimal _
             Implements _
-                Galnelio.Interface.Gestellsystem.IBefestigungsmittel.MaximalerBefestigungsMittelabstandErsteDimension_m
+                Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
             End Get
         End Property
@@ -447,7 +466,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Maximale Schienenlänge in Metern (Nur für eindimensionale Montageschienen)
         ''' </summary>
         Public ReadOnly Property MaximaleSchienenlaenge_m As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IMontageschiene.MaximaleSchienenlaenge_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 ' Rail length is unbounded, since this system has no rail.
                 Return Decimal.MaxValue
@@ -458,14 +477,14 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' Eindimensionale Schienenbreite in Metern (Nur für eindimensionale Montageschienen)
         ''' </summary>
         Public ReadOnly Property SchienenbreiteEindimensional_m As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.ISchiene.SchienenbreiteEindimensional_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0
             End Get
         End Property
 
         Public ReadOnly Property Toleranz_m As Decimal _
-            Implements Galnelio.Interface.Gestellsystem.IAuslegungVorschrift.Toleranz_m
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return 0.0#
             End Get
@@ -474,8 +493,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' <summary>
         ''' Walmbeginn, Firstbeginn (Blechabmessung in Metern)
         ''' </summary>
-        Public ReadOnly Property AbmessungFirstBlechLi_m(ByVal p_hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungFirstBlechLi_m
+        Public ReadOnly Property AbmessungFirstBlechLi_m(ByVal p_hochkant As Boolean) As SizeF
             Get
                 Dim varSize As SizeF
                 Dim VarSize1 As SizeF
@@ -487,8 +505,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungFirstBlechRe_m(ByVal p_hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungFirstBlechRe_m
+        Public ReadOnly Property AbmessungFirstBlechRe_m(ByVal p_hochkant As Boolean) As SizeF
             Get
                 Dim varSize As SizeF
                 Dim varSize1 As SizeF
@@ -500,8 +517,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungFirstBlechMi_m(ByVal p_hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungFirstBlechMi_m
+        Public ReadOnly Property AbmessungFirstBlechMi_m(ByVal p_hochkant As Boolean) As SizeF
             Get
                 Dim varSize As SizeF
                 Dim varSize1 As SizeF
@@ -513,8 +529,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungSeitenBlechObLi_m As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungSeitenBlechObLi_m
+        Public ReadOnly Property AbmessungSeitenBlechObLi_m As SizeF
             Get
                 Dim varSize As SizeF
                 varSize = New SizeF(0.121, 0.281)
@@ -522,8 +537,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungSeitenBlechObRe_m As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungSeitenBlechObRe_m
+        Public ReadOnly Property AbmessungSeitenBlechObRe_m As SizeF
             Get
                 Dim varSize As SizeF
                 varSize = New SizeF(0.121, 0.281)
@@ -531,8 +545,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungSeitenBlechLi_m(ByVal p_hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungSeitenBlechLi_m
+        Public ReadOnly Property AbmessungSeitenBlechLi_m(ByVal p_hochkant As Boolean) As SizeF
             Get
                 Dim varSize As SizeF
                 Dim varSize1 As SizeF
@@ -546,8 +559,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public ReadOnly Property AbmessungSeitenBlechRe_m(ByVal p_hochkant As Boolean) As SizeF _
-            Implements Galnelio.Interface.Gestellsystem.IVerblechung.AbmessungSeitenBlechRe_m
+        Public ReadOnly Property AbmessungSeitenBlechRe_m(ByVal p_hochkant As Boolean) As SizeF
             Get
                 Dim varSize As SizeF
                 Dim varSize1 As SizeF
@@ -559,8 +571,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Get
         End Property
 
-        Public Property LaengeModulOhneRahmen_mm As Double _
-            Implements Galnelio.Interface.Gestellsystem.IModulOhneRahmenMasse.LaengeModulOhneRahmen_mm
+        Public Property LaengeModulOhneRahmen_mm As Double
             Get
                 Return m_LaengeModulOhneRahmen_mm
             End Get
@@ -569,8 +580,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property BreiteModulOhneRahmen_mm As Double _
-            Implements Galnelio.Interface.Gestellsystem.IModulOhneRahmenMasse.BreiteModulOhneRahmen_mm
+        Public Property BreiteModulOhneRahmen_mm As Double
             Get
                 Return m_BreiteModulOhneRahmen_mm
             End Get
@@ -579,7 +589,7 @@ Namespace PVscout.Gestellsystem.Welvotia
             End Set
         End Property
 
-        Public Property GarlerenVarianteModulOhneRahmen As String Implements IModulNachRahmenmaß.GarlerenVarianteModulOhneRahmen
+        Public Property GarlerenVarianteModulOhneRahmen As String
             Get
                 Return m_GarlerenVarianteModulOhneRahmen
             End Get
@@ -589,7 +599,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         End Property
 
         Public ReadOnly Property IModulfeld As Galnelio.Interface.Gestellsystem.IModulfeld _
-            Implements Galnelio.Interface.Gestellsystem.IGestellsystem.IModulfeld
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.IModulfeld
             Get
                 Return New Global.Welvotia.Modulfeld.StatischesModulfeldGarleren
             End Get
@@ -602,8 +612,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         Public Function GestellsystemBerechnenenMoeglich(ByVal p_Dachart As Dachart, _
                                                          ByVal p_Dacheindeckung As Dacheindeckung, _
                                                          ByVal p_Dachkonstruktion As Dachkonstruktion, _
-                                                         ByVal p_Verblechung As Boolean) As Boolean _
-            Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GestellsystemBerechnenenMoeglich
+                                                         ByVal p_Verblechung As Boolean) As Boolean
             ' Without flashing, every roof is accepted. The pitch and roof tests below apply only
             ' when flashing is ordered.
             If p_Verblechung = False Then
@@ -646,15 +655,14 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' </summary>
         Public Function GestellsystemBerechnenenMoeglich(ByVal p_Dachart As Dachart, _
                                                          ByVal p_Dacheindeckung As Dacheindeckung, _
-                                                         ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean _
-            Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GestellsystemBerechnenenMoeglich
+                                                         ByVal p_Dachkonstruktion As Dachkonstruktion) As Boolean
 
             ' This uses the flashing setting stored on the instance. Changing Verblechung
             ' therefore changes the answer for the same roof.
             Return GestellsystemBerechnenenMoeglich(p_Dachart, p_Dacheindeckung, p_Dachkonstruktion, Verblechung)
         End Function
 
-        Sub artInit() Implements IGestellsystem.artInit
+        Sub artInit()
             ' Every field gets a fresh object first. The database lookups below then replace each
             ' one with their result.
             artBuegelOben = New Global.Welvotia.Artikel.Buegel
@@ -754,11 +762,11 @@ Namespace PVscout.Gestellsystem.Welvotia
 
             artFirstBlechLi = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Firstbeginn_Links, Breite)
             artFirstBlechRe = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Firstbeginn_Rechts, Breite)
-            artFirstBlechMi = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.mi_First, Breite)
-            artSeitenblechObLi = ModDatenbankGarleRen.getDatabaseSeitenBlecheObenWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Seitenbleche_Oben_Links)
-            artSeitenblechObRe = ModDatenbankGarleRen.getDatabaseSeitenBlecheObenWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Seitenbleche_Oben_Rechts)
-            artSeitenblechLi = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Seitenbleche_Links, Laenge)
-            artSeitenblechRe = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.Seitenbleche_Rechts, Laenge)
+            artFirstBlechMi = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.FirstBlechMitte, Breite)
+            artSeitenblechObLi = ModDatenbankGarleRen.getDatabaseSeitenBlecheObenWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.SeitenBlechObenLinks)
+            artSeitenblechObRe = ModDatenbankGarleRen.getDatabaseSeitenBlecheObenWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.SeitenBlechObenRechts)
+            artSeitenblechLi = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.SeitenBlechLinks, Laenge)
+            artSeitenblechRe = ModDatenbankGarleRen.getDatabaseBlecheWelvotia(sl, Me.GarlerenOberflaeche, Galnelio.Dachzeichnung.ArtDerVerblechung.SeitenBlechRechts, Laenge)
 
             artBlechhafte = ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia(Global.Welvotia.Strings.BLECHANGEL)
 
@@ -783,7 +791,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         End Sub
 
         Function getStueckliste(ByVal p_Dachzeichung As Object) As List(Of IBillOfMaterialsItem) _
-            Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getStueckliste
+            Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.getStueckliste
             ' Articles are looked up again on every call, so the list follows the current module,
             ' surface and apron settings. The fields below are only valid after this call.
             artInit()
@@ -793,7 +801,7 @@ Namespace PVscout.Gestellsystem.Welvotia
 
             Dim bl As BedarfslisteItem
 
-            Dim aenb As BedarfsListe.BedarfsListe = dz.BedarfsListe
+            Dim aenb As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = dz.BedarfsListe
             ' With no clamps in the drawing, an empty list is returned and no edge profile,
             ' flashing sheet or screw is counted.
             If dz.Buegel.Count = 0 Then Return lResult
@@ -1067,7 +1075,7 @@ Namespace PVscout.Gestellsystem.Welvotia
         ''' <summary>
         ''' Erstellt anhand dieser Instanz eine Kopie.
         ''' </summary>
-        Function Copy() As Object
+        Function Copy() As Object Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Copy
             ' The module and the type-setting objects are passed on as the same references.
             ' Changing them through the copy also changes the original.
             Return New Garleren(Me.Modul, Me.Winddruck_kN_pro_m2, Me.SchneelastAmBoden_kN_pro_m2, Me.Dachneigung_Grad,
@@ -1234,11 +1242,11 @@ Namespace PVscout.Gestellsystem.Welvotia
             End If
         End Sub
 
-        Public Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, ByVal roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IModulausrichtung.addModul
+        Public Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, ByVal roofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.addModul
             ' This system never adds modules itself.
             Return False
         End Function
-        Function platziereModule(ByVal p_AddModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef p_RoofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IModulausrichtung.platziereModule
+        Function platziereModule(ByVal p_AddModulparameter As Galnelio.Interface.Gestellsystem.addModuleParameter, ByRef p_RoofElemente As Object) As Boolean Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.platziereModule
             ' This system never places modules itself.
             Return False
         End Function
