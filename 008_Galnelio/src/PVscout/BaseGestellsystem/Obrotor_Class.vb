@@ -181,8 +181,8 @@ Namespace PVscout.BaseGestellsystem
                 ' Only the fastener and the in/out option are taken over. The stored sun and tilt
                 ' angles keep their earlier values.
                 Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ
-                Me.Befestiger = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).Befestiger
-                Me.istTrapezHF = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).OptionInOutAktiv
+                Me.Befestiger = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).Befestigungsart
+                Me.istTrapezHF = CType(m_IGestellsystem, PVscout.Gestellsystem.Obrotor.Trapez).ist_Trapez_HF
 
             Else
 
@@ -196,22 +196,22 @@ Namespace PVscout.BaseGestellsystem
 
             ' These values are shared by all three kinds and are copied whatever the branch.
             Me.Modul = iGestellsystem.Modul
-            Me.Winddruck_kN_pro_m2 = iGestellsystem.WindGeschwindigkeitVMin
-            Me.SchneelastAmBoden_kN_pro_m2 = iGestellsystem.SchneelastAmBoden
-            Me.Dachneigung_Grad = iGestellsystem.Neigung
-            Me.HoeheAttikaNord_mm = iGestellsystem.HoeheAttikaNord
-            Me.HoeheAttikaSued_mm = iGestellsystem.HoeheAttikaSued
-            Me.HoeheAttikaWest_mm = iGestellsystem.HoeheAttikaWest
-            Me.HoeheAttikaOst_mm = iGestellsystem.HoeheAttikaOst
+            Me.Winddruck_kN_pro_m2 = iGestellsystem.Winddruck_kN_pro_m2
+            Me.SchneelastAmBoden_kN_pro_m2 = iGestellsystem.SchneelastAmBoden_kN_pro_m2
+            Me.Dachneigung_Grad = iGestellsystem.Dachneigung_Grad
+            Me.HoeheAttikaNord_mm = iGestellsystem.HoeheAttikaNord_mm
+            Me.HoeheAttikaSued_mm = iGestellsystem.HoeheAttikaSued_mm
+            Me.HoeheAttikaWest_mm = iGestellsystem.HoeheAttikaWest_mm
+            Me.HoeheAttikaOst_mm = iGestellsystem.HoeheAttikaOst_mm
             Me.OptionBSMA = iGestellsystem.OptionBSMA
             Me.OptionKabelklemmen = iGestellsystem.OptionKabelklemmen
             Me.OptionErdung = iGestellsystem.OptionErdung
-            Me.ReihenverbinderGeschraubt = iGestellsystem.OptionGeschraubteReihenverbinder
-            Me.ModultraegerVormontiert = iGestellsystem.OptionModulTraegerVormontiert
-            Me.AnzahlBiegeWerkzeuge = iGestellsystem.AnzahlZPHEnBadge
+            Me.ReihenverbinderGeschraubt = iGestellsystem.ReihenverbinderGeschraubt
+            Me.ModultraegerVormontiert = iGestellsystem.ModultraegerVormontiert
+            Me.AnzahlBiegeWerkzeuge = iGestellsystem.AnzahlBiegeWerkzeuge
             Me.ReihenTeilung = iGestellsystem.ReihenTeilung
-            Me.SteinGroessePrimaer = iGestellsystem.RahmenSteingroesse
-            Me.SteinGroesseSekondaer = iGestellsystem.RahmenSteingroesseSekundaer
+            Me.SteinGroessePrimaer = iGestellsystem.SteinGroessePrimaer
+            Me.SteinGroesseSekondaer = iGestellsystem.SteinGroesseSekondaer
 
         End Sub
 

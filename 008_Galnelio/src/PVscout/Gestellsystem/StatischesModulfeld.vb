@@ -11,7 +11,7 @@ Imports PVscout.Dachzeichnung
 Namespace PVscout.Gestellsystem
 
     Public MustInherit Class StatischesModulfeld
-        Implements IModulFeld
+        Implements IModulFeld, Galnelio.Interface.Gestellsystem.IModulfeld
 
 
 

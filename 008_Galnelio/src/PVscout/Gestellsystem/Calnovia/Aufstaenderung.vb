@@ -9,6 +9,12 @@ Namespace PVscout.Gestellsystem.Calnovia
     Inherits BasisGestellCalnovia
     Implements IZweidimensionalesGestell
 
+      ' Die Festwerte wie bei den anderen Calnovia-Systemen (KlemmsystemEinlagig, FixZ)
+      Private Const c_ENDKLEMMABSTAND_M As Decimal = 0.02D
+      Private Const c_TOLERANZ_M As Decimal = 0D
+      Private Const c_MAX_SCHIENENLAENGE_M As Decimal = 20D
+      Private Const c_SCHIENENBREITEEINDIMENSIONAL As Decimal = 0.1D
+
       Public Sub New()
           MyBase.New()
       End Sub
