@@ -59,6 +59,13 @@ Namespace PVscout.Gestellsystem
             End Set
         End Property
 
+        ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
         Public ReadOnly Property EndklemmAbstand_m As Decimal Implements IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return m_endKlemmabstand_m

@@ -83,6 +83,13 @@ Namespace PVscout.Gestellsystem.IXRATEC
 			End Set
 		End Property
 
+		''' <summary>
+		''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+		''' </summary>
+		Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+			Me.Modul = p_PVModul
+		End Sub
+
 		Property Winddruck_kN_pro_m2 As Decimal
 			Get
 				Return m_Winddruck_kN_pro_m2

@@ -51,6 +51,13 @@ Namespace PVscout.Gestellsystem.Minovio
                 m_Modul = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
         Private m_Modul As Galnelio.Artikel.PVModul
         Protected Const c_XML_ELEMENT_MODUL As String = "Modul"
 

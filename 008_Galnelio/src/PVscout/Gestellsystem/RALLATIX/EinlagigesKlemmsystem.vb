@@ -361,7 +361,7 @@ Namespace PVscout.Gestellsystem.RALLATIX
 			' Only the first rail listed for the rail type is used for length and the bill of
 			' materials. If the list is empty, no rail line is written and AnzahlVerbinder stays
 			' 0, so no connectors follow.
-			Dim alleVerbinder As List(Of Schiene) = ModDatenbankRALLATIX.bey(Me.Schienentyp)
+			Dim alleVerbinder As List(Of Schiene) = ModDatenbankRALLATIX.PassendeSchienenAusDB(Me.Schienentyp)
 
 			Dim AnzahlVerbinder As Integer = 0
 			Select Case True

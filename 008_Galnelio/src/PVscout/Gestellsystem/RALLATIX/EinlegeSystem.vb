@@ -515,7 +515,7 @@ Public Class EinlegeSystem
     Private Sub SchienenInStuecklisteHinzufuegen(ByRef r_stueLi As List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem), ByVal p_Schienen As System.Collections.Generic.List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem), ByVal p_SchienenTyp As Schienentyp, ByVal dach_id As Integer)
         ' Only the first rail returned for the type is used, both as stock length and as the
         ' billed article.
-        Dim schienen As List(Of Schiene) = ModDatenbankRALLATIX.bey(p_SchienenTyp)
+        Dim schienen As List(Of Schiene) = ModDatenbankRALLATIX.PassendeSchienenAusDB(p_SchienenTyp)
 
         ' Anzahl Verbinder
         Dim anzVerbinder As Integer = 0

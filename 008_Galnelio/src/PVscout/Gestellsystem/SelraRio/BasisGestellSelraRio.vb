@@ -70,6 +70,13 @@ Namespace PVscout.Gestellsystem.SelraRio
         End Property
 
         ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
+        ''' <summary>
         ''' Der anzunehmende Druck durch Wind in kN pro m Quadrat.
         ''' </summary>
         Private m_Winddruck_kN_pro_m2 As Decimal
@@ -198,7 +205,7 @@ Namespace PVscout.Gestellsystem.SelraRio
                 If Not l_gewaehltesModul Is Nothing AndAlso _
                    (Not l_ModulDatenbank Is Nothing AndAlso l_ModulDatenbank.Count <> 0) Then
 
-                    If ModDatenbankSelraRio.bfb(l_gewaehltesModul) Is Nothing Then
+                    If ModDatenbankSelraRio.getStuetzeZuPvModul(l_gewaehltesModul) Is Nothing Then
                         If p_WarnungAusgeben = True Then
                             ModMsgBox.MsgBox(Sprache.getText("KeinSelraRioModulGewaehlt"), MsgBoxStyle.Information, "", 0UI, 0US, 0)
                         End If

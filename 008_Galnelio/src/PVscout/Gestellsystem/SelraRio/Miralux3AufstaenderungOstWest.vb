@@ -58,7 +58,7 @@ Partial Public Class Miralux3AufstaenderungOstWest
             ' Setting Modul always replaces Stuetze with the support chosen for the new module, so
             ' any support set or read earlier is lost once Modul is assigned again.
             MyBase.Modul = pruefeObPvModulMoeglichUndGibPassendesZurueck(value, True)
-            Me.Stuetze = ModDatenbankSelraRio.bfb(MyBase.Modul)
+            Me.Stuetze = ModDatenbankSelraRio.getStuetzeZuPvModul(MyBase.Modul)
         End Set
     End Property
 

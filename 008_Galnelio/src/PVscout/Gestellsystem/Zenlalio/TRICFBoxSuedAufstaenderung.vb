@@ -13,6 +13,18 @@ Partial Public Class TRICFboxSuedAufstaenderung
     Inherits BasisGestellZenlalio
     Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+    ''' <summary>
+    ''' Der größte Ballast je Bereich (ohne/mit Rückwand) in kg, den das Modulfeld beim Belegen der Module hochsetzt.
+    ''' </summary>
+    Public Property MaxBallastRandOhne_kg As Double
+    Public Property MaxBallastRandMit_kg As Double
+    Public Property MaxBallastNormalOhne_kg As Double
+    Public Property MaxBallastNormalMit_kg As Double
+    Public Property MaxBallastStoerOhne_kg As Double
+    Public Property MaxBallastStoerMit_kg As Double
+    Public Property MaxBallastEckOhne_kg As Double
+    Public Property MaxBallastEckMit_kg As Double
+
     Public Sub New()
         MyBase.New()
     End Sub
