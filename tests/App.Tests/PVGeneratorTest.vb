@@ -43,6 +43,16 @@ Public Class PVGeneratorTest
                 Return m_Breite_mm
             End Get
         End Property
+        Public ReadOnly Property Hersteller As String Implements Galnelio.Interface.Zeichnung.IPVModul.Hersteller
+            Get
+                Return ""
+            End Get
+        End Property
+        Public ReadOnly Property Typ As String Implements Galnelio.Interface.Zeichnung.IPVModul.Typ
+            Get
+                Return ""
+            End Get
+        End Property
         Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements System.Xml.Serialization.IXmlSerializable.GetSchema
             Return Nothing
         End Function

@@ -18,11 +18,11 @@ Namespace LANDANEX.Modulfeld
             For I As Integer = 0 To x.Count - 1
 
                 For Each z As ModulReihe In ModulReihenVonOben(x(I))
-                    Dim breite As Double = z.Breite
+                    Dim breite As Double = z.Laenge_mm
                     breite += tolleranz * 2
                     Dim oben As Double = Math.Round(x(I) - tolleranz)
-                    Dim unten As Double = Math.Round(x(I) + z.Hoehe + tolleranz)
-                    Dim links As Double = (z.Links + z.Rechts) / 2 - breite / 2
+                    Dim unten As Double = Math.Round(x(I) + z.Hoehe_mm + tolleranz)
+                    Dim links As Double = (z.X_Links_mm + z.X_Rechts_mm) / 2 - breite / 2
                     Dim rechts As Double = links + breite
 
                     ' Edges within 1 of a rail coordinate already present reuse that key, so rows
@@ -60,7 +60,7 @@ Namespace LANDANEX.Modulfeld
 
                     ' Base-rail coordinates are multiplied by 10 to match the segment coordinates.
                     ' Only base rails overlapping the segment are kept.
-                    Dim schienen As List(Of Rail) = New List(Of Rail)(GrundSchienen).FindAll(Function(schiene) schiene.Right * 10 >= sv.ax AndAlso schiene.Left * 10 <= sv.bx)
+                    Dim schienen As List(Of Rail) = New List(Of Rail)(GrundSchienen).FindAll(Function(schiene) schiene.Right * 10 >= sv.Start AndAlso schiene.Left * 10 <= sv.Ende)
                     schienen.Sort(New SchienenSorterVonLinksNachRechts())
 
                     If schienen.Count > 0 Then
@@ -68,16 +68,16 @@ Namespace LANDANEX.Modulfeld
                         Dim letzteSchiene As Rail = schienen(schienen.Count - 1)
                         ' The rail is only ever widened, never shortened, so it reaches the outer
                         ' edges of the first and last overlapped base rails.
-                        If sv.ax > ersteSchiene.Left * 10 Then
-                            sv.ax = ersteSchiene.Left * 10
+                        If sv.Start > ersteSchiene.Left * 10 Then
+                            sv.Start = ersteSchiene.Left * 10
                         End If
-                        If sv.bx < letzteSchiene.Right * 10 Then
-                            sv.bx = letzteSchiene.Right * 10
+                        If sv.Ende < letzteSchiene.Right * 10 Then
+                            sv.Ende = letzteSchiene.Right * 10
                         End If
                     End If
 
                     ' Shifted by half the rail width so the rail is centred on the row edge.
-                    Dim pk As New PointF(CSng(sv.ax / 10), CSng(k.Key / 10 - Me.Roofelemente.SchienenBreite * 0.5)) ''< in Zentimeter
+                    Dim pk As New PointF(CSng(sv.Start / 10), CSng(k.Key / 10 - Me.Roofelemente.SchienenBreite * 0.5)) ''< in Zentimeter
                     Dim groesse As New SizeF(CSng(sv.Laenge / 10), CSng(Me.Gestellsystem.EinlegeschienenBreite * 100))
                     Dim gk As New Rail(pk, Me.Massstab, Me.Roofelemente, groesse, New List(Of Integer), enumArtDerSchiene.Einlegeschiene)
                     gk.checkAlways = True
@@ -100,7 +100,7 @@ Namespace LANDANEX.Modulfeld
             Dim ueberstand As Double = CDbl(Me.Gestellsystem.Ueberstand)
             Dim gesamtLaenge As Double = 0
             For Each zr0 As Rail In GrundSchienen
-                gesamtLaenge = gesamtLaenge + zr0.Laenge - ueberstand * 2
+                gesamtLaenge = gesamtLaenge + zr0.Laenge_m - ueberstand * 2
             Next
 
             ' If the hook count rounds to 0, the spacing becomes infinite and every base rail gets
@@ -111,7 +111,7 @@ Namespace LANDANEX.Modulfeld
                 Dim maxAbstand As Double = abstand
                 Dim o As Double = 0.1
                 ueberstand = CDbl(Me.Gestellsystem.Ueberstand)
-                Dim laenge As Double = zr.Laenge
+                Dim laenge As Double = zr.Laenge_m
                 ' Always at least 2 points. For example, length 5, overhang 0.2 and spacing 1.2
                 ' give 4.6 / 1.2 + 1 = 4.83, which rounds up to 5.
                 Dim anz As Integer = CInt(Math.Ceiling(Math.Max((laenge - 2 * ueberstand) / maxAbstand + 1, 2)))
@@ -138,12 +138,12 @@ Namespace LANDANEX.Modulfeld
                     Dim pos As PointF = Nothing
                     For i As Integer = 0 To anz - 1
                         If Me.GrundschienenVertikal Then
-                            pos = New PointF(CSng(zr.Position.X + CDbl(Me.Befestigungsmittel.Breite) * 0.5), CSng(zr.Position.Y + ueberstand * 100 + i * teilung))
+                            pos = New PointF(CSng(zr.positionInCM.X + CDbl(Me.Befestigungsmittel.Breite) * 0.5), CSng(zr.positionInCM.Y + ueberstand * 100 + i * teilung))
                         Else
-                            pos = New PointF(CSng(zr.Position.X + ueberstand * 100 + i * teilung), CSng(zr.Position.Y + CDbl(Me.Befestigungsmittel.Breite) * 0.5))
+                            pos = New PointF(CSng(zr.positionInCM.X + ueberstand * 100 + i * teilung), CSng(zr.positionInCM.Y + CDbl(Me.Befestigungsmittel.Breite) * 0.5))
                         End If
 
-                        Dim bp As New RafterPoint(pos, Me.Roofelemente.Massstab, Me.Roofelemente, -1, 10)
+                        Dim bp As New RafterPoint(pos, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
                         bp.checkAlways = True
                         BefestigungsPunkte.Add(bp)
                     Next
@@ -156,12 +156,12 @@ Namespace LANDANEX.Modulfeld
                     Dim ya As PointF = Nothing
                     For A As Integer = 0 To anz - 1
                         If Me.GrundschienenVertikal Then
-                            ya = New PointF(CSng(zr.Position.X + CDbl(Me.Befestigungsmittel.Breite) * 0.5), CSng(zr.Position.Y + o * 100 / 2 + A * y + w * 100))
+                            ya = New PointF(CSng(zr.positionInCM.X + CDbl(Me.Befestigungsmittel.Breite) * 0.5), CSng(zr.positionInCM.Y + o * 100 / 2 + A * y + w * 100))
                         Else
-                            ya = New PointF(CSng(zr.Position.X + o * 100 / 2 + A * y + w * 100), CSng(zr.Position.Y + CDbl(Me.Befestigungsmittel.Breite) * 0.5))
+                            ya = New PointF(CSng(zr.positionInCM.X + o * 100 / 2 + A * y + w * 100), CSng(zr.positionInCM.Y + CDbl(Me.Befestigungsmittel.Breite) * 0.5))
                         End If
 
-                        Dim p As New RafterPoint(ya, Me.Roofelemente.Massstab, Me.Roofelemente, -1, 10)
+                        Dim p As New RafterPoint(ya, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
                         p.checkAlways = True
                         BefestigungsPunkte.Add(p)
                     Next

@@ -280,12 +280,12 @@ Namespace LANDANEX.Modulfeld
                     ' Undoes the factor ten from the key to get back the Y position.
                     Dim key As String = CType(CType(Galnelio.Helper.mySplitString(zeileSpalteStrecken.Key, Galnelio.Helper.Schluesseldelimiter)(0), Double) / 10.0, String)
                     'setzeSchienen
-                    Dim SchienenPosition As PointF = New PointF(CType(sTr.vonStrecke, Double) / 10.0 - SchienenbreiteEindimensional_m * 100, CType(key, Single))
+                    Dim SchienenPosition As PointF = New PointF(CType(sTr.Start, Double) / 10.0 - SchienenbreiteEindimensional_m * 100, CType(key, Single))
                     If Not RoofElemente.ListeTupleBodenprofile.Contains(key) Then RoofElemente.ListeTupleBodenprofile.Add(key, New List(Of Tuple(Of String, Single)))
                     RoofElemente.ListeTupleBodenprofile(key).Sort(New RoofElemente.TupleListeRoofTypeComparer)
                     ' Adds the same amount at both ends. Example: a width of 0.04 adds 4 at each
                     ' end, so the rail is 8 longer than the strip.
-                    Dim grundschienenbreite = (CType(sTr.nachStrecke - sTr.vonStrecke, Double) / 10.0) + (2.0F * SchienenbreiteEindimensional_m * 100)
+                    Dim grundschienenbreite = (CType(sTr.Ende - sTr.Start, Double) / 10.0) + (2.0F * SchienenbreiteEindimensional_m * 100)
                     Dim boden As New Rail(SchienenPosition, skalierungsFaktor, RoofElemente, New SizeF(grundschienenbreite, 2.0F * SchienenbreiteEindimensional_m * 100), New List(Of Integer), enumArtDerSchiene.Grundschiene)
                     Me.Schienen.Add(boden)
                 Next

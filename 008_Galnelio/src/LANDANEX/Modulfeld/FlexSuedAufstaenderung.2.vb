@@ -126,27 +126,27 @@ Namespace LANDANEX.Modulfeld
         ''' uses width only. All sizes are passed in metres.
         ''' </summary>
         Private Function getL1_m() As Double
-            Return Me.Gestellsystem.getL1_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
+            Return Me.Gestellsystem.cal_L1_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
         End Function
 
         Private Function getL2_m() As Double
-            Return Me.Gestellsystem.getL2_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
+            Return Me.Gestellsystem.cal_L2_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
         End Function
 
         Private Function getL3_m() As Double
-            Return Me.Gestellsystem.getL3_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
+            Return Me.Gestellsystem.cal_L3_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Laenge_mm / 1000))
         End Function
 
         Private Function getL4_m() As Double
-            Return Me.Gestellsystem.getL4_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Breite_mm / 1000))
+            Return Me.Gestellsystem.cal_L4_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Breite_mm / 1000))
         End Function
 
         Private Function getL5_m() As Double
-            Return Me.Gestellsystem.getL5_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Breite_mm / 1000))
+            Return Me.Gestellsystem.cal_L5_m(Me.Gebaeude.Hoehe_mm / 1000, CDbl(Me.Gebaeude.Breite_mm / 1000))
         End Function
 
         Private Function getL6_m() As Double
-            Return Me.Gestellsystem.getL6_m(CDbl(Me.Gebaeude.Breite_mm / 1000))
+            Return Me.Gestellsystem.cal_L6_m(CDbl(Me.Gebaeude.Breite_mm / 1000))
         End Function
 
         Private Function getModulanzahlNiedrigerAlsVergleichswert(p_vergleichsWert As Integer) As Integer

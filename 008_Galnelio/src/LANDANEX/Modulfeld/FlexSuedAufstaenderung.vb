@@ -26,6 +26,18 @@ Partial Public Class FlexSuedAufstaenderung
         Me.berechneBallast()
     End Sub
 
+    ''' <summary>
+    ''' A ballasted rack has no roof hooks and its rails are not extended, as in the east-west
+    ''' Flex field.
+    ''' </summary>
+    Protected Overrides Function getHakenProQmTheoretisch() As Double
+        Return 0
+    End Function
+
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+
+    End Sub
+
 #Region "Windlastberechnungen"
 
     Private m_DIN_EN1991_1_4_DE As DIN_EN1991_1_4_DE

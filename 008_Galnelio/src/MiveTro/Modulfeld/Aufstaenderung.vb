@@ -214,7 +214,7 @@ Public Class Aufstaenderung
 
         ' Inset from each column edge is a fifth of the effective portrait module width, e.g. 1.0
         ' m gives 200 mm.
-        Dim Korrektur As Double = Me.Gestellsystem.ModulAbmessungEffektiv_m(Dachzeichnung.enumModulausrichtung.Hochkant).Width / 5 * 1000 'mm
+        Dim Korrektur As Double = Me.Gestellsystem.ModulAbmessungEffektiv_m(True).Width / 5 * 1000 'mm
 
         For Each modulSpaltenListe As List(Of Dachzeichnung.Controls.ModulSpalte) In ModulSpaltenVonLinks.Values
             For Each modulSpalte As Dachzeichnung.Controls.ModulSpalte In modulSpaltenListe
@@ -240,7 +240,7 @@ Public Class Aufstaenderung
 
         ' Times 100 turns metres into the same unit as the /10-scaled millimetre values below,
         ' e.g. 0.3 m gives 30.
-        Dim rueckblech_mm As Double = Me.Gestellsystem.getLaengeRueckblech_m(Dachzeichnung.enumModulausrichtung.Hochkant) * 100
+        Dim rueckblech_mm As Double = Me.Gestellsystem.getLaengeRueckblech_m(True) * 100
 
         For Each Linie As KeyValuePair(Of Double, List(Of Dachzeichnung.Strecke)) In KomplettStreckenProLinienX_X
             ' One rail is created for each segment this returns.

@@ -20,7 +20,7 @@ Namespace RALLATIX.Modulfeld
 #Region "Methoden"
 
 #Region "Methoden zum Erzeugen aus beliebiger Anordnung"
-        Private Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
             ' Builds the fields for one orientation. Two modules are linked as neighbours when the
             ' gap between them is within the scaled spacing, and each field is one connected group
             ' of linked modules. Returns Nothing for an empty module list.
@@ -29,16 +29,16 @@ Namespace RALLATIX.Modulfeld
             ' the nominal spacing still count as neighbours.
             p_AbstandHorizontal_mm *= 1.0F + erlaubterZwischenraum
             p_AbstandVertikal_mm *= 1.0F + erlaubterZwischenraum
-            For Each pv As PVModul In p_ListeModule
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 ' Neighbour lists are rebuilt from scratch for every module, so only links found
                 ' in this pass remain.
-                pv.LinkeNachbarn = New List(Of PVModul)
-                pv.RechteNachbarn = New List(Of PVModul)
-                pv.ObereNachbarn = New List(Of PVModul)
-                pv.UntereNachbarn = New List(Of PVModul)
+                pv.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                pv.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                pv.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                pv.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Next
             Dim x1Quelle, y1Quelle, x2Quelle, y2Quelle, x1, y1, x2, y2 As Double
-            For Each pv As PVModul In p_ListeModule
+            For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 x1Quelle = pv.PositionInMM.X
                 x2Quelle = pv.PositionInMM.X + pv.sizeInMM.Width
                 y1Quelle = pv.PositionInMM.Y
@@ -46,7 +46,7 @@ Namespace RALLATIX.Modulfeld
 
                 ' Every ordered pair is visited, so each pair is tested twice, once from each
                 ' side.
-                For Each saugPv As PVModul In p_ListeModule
+                For Each saugPv As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                     If pv Is saugPv Then
                         'Gleiches Modul gewählt, also darf hier nichts gesucht werden.
                     Else
@@ -106,15 +106,15 @@ Namespace RALLATIX.Modulfeld
             Next
 
             ' Working copy, so removing grouped modules leaves the caller's collection untouched.
-            Dim tmpModulListe As New List(Of PVModul)
+            Dim tmpModulListe As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             tmpModulListe.AddRange(p_ListeModule)
             Dim listeModulfelder As List(Of IModulFeld) = Nothing
 
-            Dim tmpPVModule As List(Of PVModul)
+            Dim tmpPVModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' The loop ends only once every module has been removed as part of some field.
             While tmpModulListe.Count > 0
 
-                tmpPVModule = New List(Of PVModul)
+                tmpPVModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 tmpPVModule = StatischesModulfeld.erzeugeZusammenhaengendesFeld(tmpModulListe.Item(0), tmpPVModule)
 
                 'Basisdaten für neues Modulfeld vorhanden
@@ -124,7 +124,7 @@ Namespace RALLATIX.Modulfeld
 
                 'Modulfeld erzeugt und gespeichert
                 'Nun Module aus Liste Übrige entfernen die Bestandteil des Modulfeldes sind
-                For Each pv As PVModul In tmpPVModule
+                For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In tmpPVModule
                     tmpModulListe.Remove(pv)
                 Next
             End While
@@ -137,14 +137,14 @@ Namespace RALLATIX.Modulfeld
         ''' Portrait and landscape modules are grouped separately with their own spacings, so they
         ''' never share a field. Returns an empty list, never Nothing.
         ''' </summary>
-        Public Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
+        Public Overloads Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As ICollection(Of IModulFeld)
             'Baukasten um von inaktiv oder ohne MD Modulfeldern aktive zu erstellen.
 
             'Verfahren: Alle Module werden untersucht und Nachbarn innerhalb des Abstands gesucht.
             'Falls kein Anschluss: Neues Modulfeld.
-            Dim listePortraitModule As New List(Of PVModul)
-            Dim listeLandscapeModule As New List(Of PVModul)
-            For Each tmpPV As PVModul In p_ListeModule
+            Dim listePortraitModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim listeLandscapeModule As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            For Each tmpPV As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If tmpPV.Hochkant Then
                     listePortraitModule.Add(tmpPV)
                 Else

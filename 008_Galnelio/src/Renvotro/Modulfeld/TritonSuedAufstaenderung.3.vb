@@ -26,7 +26,7 @@ Partial Public Class TritonSuedAufstaenderung
             ' depth, so no depth test is made and the L strips count as Nordecke.
             If Me.Randbedingungen.wertModulausrichtung / 1000 <= Me.StreifenbreiteC4_m Then
                 zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
-            ElseIf istZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
+            ElseIf HelperMathe.liegtZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
                 zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
             Else
                 zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
@@ -37,8 +37,8 @@ Partial Public Class TritonSuedAufstaenderung
             ' middle becomes Zwischenzone and no Innerezone occurs. For example, 14 m less 10 m is
             ' 4, within 2 × 3 m.
             If Me.Randbedingungen.wertModulausrichtung / 1000 <= Me.StreifenbreiteC4_m Then
-                If istZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
+                If HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                 Else
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Zwischenzone
@@ -46,9 +46,9 @@ Partial Public Class TritonSuedAufstaenderung
             Else
                 ' Outside the C4 depth, only the top band of each L strip is Nordecke and the rest
                 ' of the strip is Randzone.
-                If istZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
-                    If istZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
+                If HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
+                    If HelperMathe.liegtZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
                         zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                     Else
                         zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
@@ -60,25 +60,25 @@ Partial Public Class TritonSuedAufstaenderung
         Else
             ' Wider fields leave room for Innerezone beyond the S7 strip next to each L strip.
             If Me.Randbedingungen.wertModulausrichtung / 1000 <= Me.StreifenbreiteC4_m Then
-                If istZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
+                If HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
-                ElseIf istZwischen(Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m + Me.StreifenbreiteS7_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m - Me.StreifenbreiteS7_m, Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) Then
+                ElseIf HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m + Me.StreifenbreiteS7_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m - Me.StreifenbreiteS7_m, Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) Then
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Zwischenzone
                 Else
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Innerezone
                 End If
             Else
-                If istZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
-                    If istZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
+                If HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, Me.Feldgrenzen.Rechts_mm / 1000, p_Modul.Verankerung / 1000) Then
+                    If HelperMathe.liegtZwischen(Me.Feldgrenzen.Oben_mm / 1000, Me.Feldgrenzen.Oben_mm / 1000 + Me.StreifenbreiteC4_m, p_Modul.Position / 100) Then
                         zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                     Else
                         zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
                     End If
-                ElseIf istZwischen(Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m + Me.StreifenbreiteS7_m, p_Modul.Verankerung / 1000) _
-                    OrElse istZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m - Me.StreifenbreiteS7_m, Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) Then
+                ElseIf HelperMathe.liegtZwischen(Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m, Me.Feldgrenzen.Links_mm / 1000 + Me.StreifenbreiteL_m + Me.StreifenbreiteS7_m, p_Modul.Verankerung / 1000) _
+                    OrElse HelperMathe.liegtZwischen(Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m - Me.StreifenbreiteS7_m, Me.Feldgrenzen.Rechts_mm / 1000 - Me.StreifenbreiteL_m, p_Modul.Verankerung / 1000) Then
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Zwischenzone
                 Else
                     zoneModul = Renvotro.Gestellsystem.Ballastberechnung.Zone.Innerezone

@@ -26,7 +26,7 @@ Partial Public Class StatischesModulfeldGarleren
         For i As Integer = 0 To modulreihen_zeilen_index_liste.Count - 1
             For Each reihe_1 As ModulReihe In ModulReihenVonOben(modulreihen_zeilen_index_liste(i))
 
-                Dim lattung_breite As Double = reihe_1.Breite
+                Dim lattung_breite As Double = reihe_1.Laenge_mm
                 ' Adds 100 on each side. Example: a row width of 1600 gives 1800, and edge margins
                 ' of 5 and 5 add 50 and 50 more, giving 1900.
                 lattung_breite = lattung_breite + min_dist + max_dist
@@ -36,11 +36,11 @@ Partial Public Class StatischesModulfeldGarleren
                 End If
 
                 Dim y_oben As Double = modulreihen_zeilen_index_liste(i)
-                Dim y_unten As Double = modulreihen_zeilen_index_liste(i) + reihe_1.Hoehe
+                Dim y_unten As Double = modulreihen_zeilen_index_liste(i) + reihe_1.Hoehe_mm
 
                 ' Centres the widened batten on the row's middle. Example: Xl 1000, Xr 2600 and
                 ' width 1800 give 900 to 2700.
-                Dim x_links As Double = (reihe_1.Xl + reihe_1.Xr) / 2 - lattung_breite / 2
+                Dim x_links As Double = (reihe_1.X_Links_mm + reihe_1.X_Rechts_mm) / 2 - lattung_breite / 2
                 Dim x_rechts As Double = x_links + lattung_breite
 
                 If Not lattung_liste.ContainsKey(y_oben) Then
@@ -69,11 +69,11 @@ Partial Public Class StatischesModulfeldGarleren
                 ' computed length.
                 If Me.RoofElemente.parentRoof.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
 
-                    Dim sparren_liste As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)(Me.RoofElemente.ListeDachkonstruktion).FindAll(Function(d) d.Rechts / 10 >= lattung.Anfang AndAlso d.Links / 10 <= lattung.Ende)
+                    Dim sparren_liste As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)(Me.RoofElemente.ListeDachkonstruktion).FindAll(Function(d) d.Rechts / 10 >= lattung.Start AndAlso d.Links / 10 <= lattung.Ende)
 
                     sparren_liste.Sort(New SparrenSorterVonLinksNachRechts())
 
-                    Dim linker_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(lattung.Anfang / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
+                    Dim linker_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(lattung.Start / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
                     Dim rechter_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(lattung.Ende / 10), False, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
 
                     If linker_sparren IsNot Nothing Then
@@ -83,7 +83,7 @@ Partial Public Class StatischesModulfeldGarleren
                         ' The start moves to the rafter's left edge only when liegtInRegion
                         ' reports the 10 by 10 probe there as not in the region.
                         If Not Me.RoofElemente.liegtInRegion(rect_links, region_links) Then
-                            lattung.Anfang = linker_sparren.Links / 10
+                            lattung.Start = linker_sparren.Links / 10
                         End If
                     End If
 
@@ -104,8 +104,8 @@ Partial Public Class StatischesModulfeldGarleren
                         Dim erster_sparren As Dachkonstruktion = sparren_liste(0)
                         Dim letzter_sparren As Dachkonstruktion = sparren_liste(sparren_liste.Count - 1)
 
-                        If lattung.Anfang > erster_sparren.Links / 10 Then
-                            lattung.Anfang = erster_sparren.Links / 10
+                        If lattung.Start > erster_sparren.Links / 10 Then
+                            lattung.Start = erster_sparren.Links / 10
                         End If
 
                         If lattung.Ende < letzter_sparren.Rechts / 10 Then
@@ -117,7 +117,7 @@ Partial Public Class StatischesModulfeldGarleren
 
                 ' Measured from the bottom of the roof element, since the key is counted from the
                 ' top.
-                Dim linker_punkt As New PointF(CSng(lattung.Anfang / 10), CSng(Me.RoofElemente.Height / 10.0F - kvp.Key / 10 - Me.RoofElemente.HoeheHolzlattung * 0.5 + 6.5))
+                Dim linker_punkt As New PointF(CSng(lattung.Start / 10), CSng(Me.RoofElemente.Height / 10.0F - kvp.Key / 10 - Me.RoofElemente.HoeheHolzlattung * 0.5 + 6.5))
 
                 ' A new ID is one more than the last batten's ID, or 0 when the list is empty.
                 ' This assumes the last entry holds the highest ID.
@@ -162,14 +162,14 @@ Partial Public Class StatischesModulfeldGarleren
         For i As Integer = 0 To modulreihen_zeilen_index_liste.Count - 1
             For Each reihe_1 As ModulReihe In ModulReihenVonOben(modulreihen_zeilen_index_liste(i))
 
-                Dim zwischen_raum As Double = reihe_1.Breite
+                Dim zwischen_raum As Double = reihe_1.Laenge_mm
                 zwischen_raum = zwischen_raum + abstand1 + abstand2
 
                 If Me.Gestellsystem.MitRandabstand Then
                     zwischen_raum = zwischen_raum + Me.RandabstandLinks.Width * 10 + Me.RandabstandRechts.Width * 10
                 End If
 
-                Dim x_links As Double = (reihe_1.Xl + reihe_1.Xr) / 2 - zwischen_raum / 2
+                Dim x_links As Double = (reihe_1.X_Links_mm + reihe_1.X_Rechts_mm) / 2 - zwischen_raum / 2
                 Dim x_rechts As Double = x_links + zwischen_raum
 
                 Dim sparren As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)(Me.RoofElemente.ListeDachkonstruktion).FindAll(Function(d) d.Rechts / 10 >= x_links AndAlso d.Links / 10 <= x_rechts)
@@ -203,7 +203,7 @@ Partial Public Class StatischesModulfeldGarleren
                 ' The length is recomputed because snapping may have moved either end.
                 zwischen_raum = x_rechts - x_links
 
-                Dim linker_punkt As New PointF(CSng(x_links / 10), CSng(Me.RoofElemente.Height / 10.0F - reihe_1.Y / 10 - reihe_1.Hoehe / 2 / 10 - Me.RoofElemente.HoeheHolzlattung * 0.5 + 6.5))
+                Dim linker_punkt As New PointF(CSng(x_links / 10), CSng(Me.RoofElemente.Height / 10.0F - reihe_1.Y_Oben_mm / 10 - reihe_1.Hoehe_mm / 2 / 10 - Me.RoofElemente.HoeheHolzlattung * 0.5 + 6.5))
 
                 Dim neue_id As Integer = 0
 

@@ -77,7 +77,7 @@ Namespace Zenlalio.Modulfeld
 
         Public Overloads ReadOnly Property Gestellsystem As PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung
             Get
-                Return DirectCast(MyBase.m_Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung)
+                Return DirectCast(Me.DatenZeichnung.Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoOstWestAufstaenderung)
             End Get
         End Property
 

@@ -34,12 +34,12 @@ Namespace Zenlalio.Modulfeld
         ''' <returns>Liefert eine Liste von Modulfelder zurück</returns>
         ''' <remarks></remarks>
         ''' 
-        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of PVModul), _
+        Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), _
                         ByVal p_AbstandHorizontal_mm As Double, _
                         ByVal p_AbstandVertikal_mm As Double, _
                         ByRef r_dach As UserRoofComplete) As ICollection(Of IModulFeld)
 
-            Dim l_Modulliste_ As List(Of PVModul)
+            Dim l_Modulliste_ As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' Listen definieren
 
             '-> Nachbarmodul wird hier als modulWurzel betrachtet und die nachbar module der Wurzels werden eingetragen.
@@ -57,11 +57,11 @@ Namespace Zenlalio.Modulfeld
             ' The neighbour lists are rebuilt on every call. Links left over from an earlier call
             ' would otherwise pull modules into the wrong field. This reset must finish before the
             ' pair loop, because that loop also writes into the other module's lists.
-            For Each l_PVModul As PVModul In p_ListeModule
-                l_PVModul.LinkeNachbarn = New List(Of PVModul)
-                l_PVModul.RechteNachbarn = New List(Of PVModul)
-                l_PVModul.ObereNachbarn = New List(Of PVModul)
-                l_PVModul.UntereNachbarn = New List(Of PVModul)
+            For Each l_PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
+                l_PVModul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                l_PVModul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                l_PVModul.ObereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                l_PVModul.UntereNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Next
 
             Dim l_ModulLinks As Double
@@ -197,7 +197,7 @@ Namespace Zenlalio.Modulfeld
             Next l_Modul
             '==> wenn ich hier die module Feld-weise zusmmengefasst probiert habe hat es zu viele Fehler gegeben.
             '-> für jedes modulfeld wird hier eine Modultrage angelegt
-            l_Modulliste_ = New List(Of PVModul)
+            l_Modulliste_ = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' The list is copied so that removing grouped modules never alters the caller's
             ' collection.
             l_Modulliste_.AddRange(p_ListeModule)
@@ -210,8 +210,8 @@ Namespace Zenlalio.Modulfeld
             ' because the seed is always part of the returned group and is removed below.
             While l_Modulliste_.Count > 0
 
-                Dim l_ZusamemnHaengendeModule As List(Of PVModul)
-                l_ZusamemnHaengendeModule = New List(Of PVModul)
+                Dim l_ZusamemnHaengendeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+                l_ZusamemnHaengendeModule = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
                 ' Array der zusammenhängenden Module auffüllen
                 l_ZusamemnHaengendeModule = erzeugeZusammenhaengendesFeld(l_Modulliste_.Item(0), l_ZusamemnHaengendeModule)
                 ' Wenn Module vorhanden
@@ -220,7 +220,7 @@ Namespace Zenlalio.Modulfeld
                 ' frame.
                 l_Modulfelder.Add(New Zweilagig(l_ZusamemnHaengendeModule, r_dach.RoofElemente1, r_dach.DatenZeichnung))
 
-                For Each m As PVModul In l_ZusamemnHaengendeModule
+                For Each m As Galnelio.Dachzeichnung.Controls.PVModul In l_ZusamemnHaengendeModule
                     l_Modulliste_.Remove(m)
                 Next
 
@@ -239,7 +239,7 @@ Namespace Zenlalio.Modulfeld
         ''' <remarks>zur info für <seealso cref="erzeugeZusammenhaengendesFeld"/>
         ''' Ist eine rekusive Funktion um zusammenhängende module zu suchen
         ''' </remarks>
-        Protected Overloads Shared Function erzeugeZusammenhaengendesFeld(ByVal p_PVMdul As PVModul, ByVal p_ZusamemnHaengendeModule As List(Of PVModul)) As List(Of PVModul)
+        Protected Overloads Shared Function erzeugeZusammenhaengendesFeld(ByVal p_PVMdul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_ZusamemnHaengendeModule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)) As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             ' Das übergebene module in die liste der zusammenhängerdne module eintragen
             If Not p_ZusamemnHaengendeModule.Contains(p_PVMdul) Then p_ZusamemnHaengendeModule.Add(p_PVMdul)
 
@@ -248,7 +248,7 @@ Namespace Zenlalio.Modulfeld
             If p_PVMdul.LiegtLinkerNachbarExakInDerFlucht Then
                 ' The recursion goes one level deeper for every newly reached module, so its depth
                 ' can approach the size of the field.
-                For Each l_PVModul As PVModul In p_PVMdul.LinkeNachbarn
+                For Each l_PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.LinkeNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(l_PVModul) Then
                         ' Element eintragen und auf den Element eine Rekursion durchführen
                         p_ZusamemnHaengendeModule.Add(l_PVModul)
@@ -262,7 +262,7 @@ Namespace Zenlalio.Modulfeld
             End If
 
             If p_PVMdul.LiegtRechterNachbarExakInDerFlucht Then
-                For Each l_PVModul As PVModul In p_PVMdul.RechteNachbarn
+                For Each l_PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.RechteNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(l_PVModul) Then
                         ' Element eintragen und auf den Element eine Rekursion durchführen
                         p_ZusamemnHaengendeModule.Add(l_PVModul)
@@ -274,7 +274,7 @@ Namespace Zenlalio.Modulfeld
             End If
 
             If p_PVMdul.LiegtObererNachbarExakInDerFlucht Then
-                For Each l_PVModul As PVModul In p_PVMdul.ObereNachbarn
+                For Each l_PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.ObereNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(l_PVModul) Then
                         ' Element eintragen und auf den Element eine Rekursion durchführen
                         p_ZusamemnHaengendeModule.Add(l_PVModul)
@@ -287,7 +287,7 @@ Namespace Zenlalio.Modulfeld
 
 
             If p_PVMdul.LiegtUntererNachbarExakInDerFlucht Then
-                For Each l_PVModul As PVModul In p_PVMdul.UntereNachbarn
+                For Each l_PVModul As Galnelio.Dachzeichnung.Controls.PVModul In p_PVMdul.UntereNachbarn
                     If Not p_ZusamemnHaengendeModule.Contains(l_PVModul) Then
                         ' Element eintragen und auf den Element eine Rekursion durchführen
                         p_ZusamemnHaengendeModule.Add(l_PVModul)
@@ -305,15 +305,15 @@ Namespace Zenlalio.Modulfeld
         ''' Portrait and landscape modules are grouped separately, so a field never mixes
         ''' orientations, and each orientation uses its own gap values.
         ''' </summary>
-        Public Overloads Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As System.Collections.Generic.ICollection(Of IModulFeld)
-            Dim l_ModuleQuer As New List(Of PVModul)
-            Dim l_ModuleHochkant As New List(Of PVModul)
+        Public Overloads Overrides Function erzeugeZusammenGefassteModulFelder(ByVal p_ListeModule As System.Collections.Generic.ICollection(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_HochkantAbstandHorizontal_mm As Double, ByVal p_HochkantAbstandVertikal_mm As Double, ByVal p_QuerAbstandHorizontal_mm As Double, ByVal p_QuerAbstandVertikal_mm As Double, ByRef r_Dach As Galnelio.Dachzeichnung.UserRoofComplete, ByVal p_EinrueckungMontageschieneProzent As Double) As System.Collections.Generic.ICollection(Of IModulFeld)
+            Dim l_ModuleQuer As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
+            Dim l_ModuleHochkant As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
             Dim ll_Modulfeld As List(Of IModulFeld)
             Dim l_ModulfelderQuer As ICollection(Of IModulFeld), l_ModulfelderHochkant As ICollection(Of IModulFeld)
 
 
             '-> Modulfeld mit hochkantmodulen liefert Modulfelder mit gleichartigen hochkantmodulen
-            For Each l_modul As PVModul In p_ListeModule
+            For Each l_modul As Galnelio.Dachzeichnung.Controls.PVModul In p_ListeModule
                 If l_modul.Hochkant Then
                     l_ModuleHochkant.Add(l_modul)
                 Else

@@ -9,6 +9,9 @@ Namespace Galnelio.Interface.Zeichnung
         ''' <summary>Abmessungen des Moduls hochkant: Breite waagrecht, Laenge in Fallrichtung.</summary>
         ReadOnly Property Laenge_mm As Decimal
         ReadOnly Property Breite_mm As Decimal
+        ''' <summary>Hersteller und Typbezeichnung des Moduls.</summary>
+        ReadOnly Property Hersteller As String
+        ReadOnly Property Typ As String
     End Interface
 
 End Namespace
