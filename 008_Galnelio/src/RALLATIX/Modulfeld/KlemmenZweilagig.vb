@@ -56,8 +56,8 @@ Namespace RALLATIX.Modulfeld
             r_roofElemente.ListeSchienen.AddRange(GrundSchienen)
             r_roofElemente.RafterPoints.AddRange(BefestigungsPunkte)
 
-            r_bedarfsListe.Haken += Anzahl100Befestigungen
-            r_bedarfsListe.EndKlamme += anzahlEndklemmen
+            r_bedarfsListe.AnzahlBefestigungsmittel_St += Anzahl100Befestigungen
+            r_bedarfsListe.AnzahlEndklemmen_St += anzahlEndklemmen
             r_bedarfsListe.EndKlamme110 += anzahlEndklemmen110
             r_bedarfsListe.Klammerstücke += Anzahl100Klammerstücke
         End Sub

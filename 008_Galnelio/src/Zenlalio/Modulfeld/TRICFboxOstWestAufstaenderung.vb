@@ -269,7 +269,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         r_bedarfsListe.AnzahlSchienenLang = AnzahlSchienenLang + r_bedarfsListe.AnzahlSchienenLang
 
         'Stützen
-        r_bedarfsListe.AnzahlStuetzen = AnzahlStuetzen + r_bedarfsListe.AnzahlStuetzen
+        r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St = AnzahlStuetzen + r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St
 
         'TRICF Module
         r_bedarfsListe.AnzahlTRICF = PvModule.Where(Function(pvm) TypeOf pvm Is Zenlalio.Dachzeichnung.Controls.PVModulTRICF).Count + r_bedarfsListe.AnzahlTRICF

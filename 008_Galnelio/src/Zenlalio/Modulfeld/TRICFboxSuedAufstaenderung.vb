@@ -257,7 +257,7 @@ Namespace Zenlalio.Modulfeld
             r_bedarfsListe.AnzahlEndklemmen_St = Me.anzahlEndklemmen + r_bedarfsListe.AnzahlEndklemmen_St
             r_bedarfsListe.AnzahlMittelklemmen_St = Me.anzahlMittelklemmen + r_bedarfsListe.AnzahlMittelklemmen_St
             r_bedarfsListe.AnzahlRueckwaende = Me.anzahlRueckwand + r_bedarfsListe.AnzahlRueckwaende
-            r_bedarfsListe.AnzahlStuetzen = Me.anzahlStuetzen + r_bedarfsListe.AnzahlStuetzen
+            r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St = Me.anzahlStuetzen + r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St
             ' Only modules outside the edge zones count toward this total.
             r_bedarfsListe.AnzahlModuleOhneRandbereich = Me.PvModule.Where(Function(modul) Not modul.IstInRandbereich).Count + r_bedarfsListe.AnzahlModuleOhneRandbereich
 

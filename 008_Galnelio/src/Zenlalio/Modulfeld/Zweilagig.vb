@@ -291,7 +291,7 @@ Partial Public Class Zweilagig
         r_bedarfsListe.SummeModule += Me.AnzahlModule
         r_bedarfsListe.TotalLaenge += Me.TotalLaenge
         r_bedarfsListe.TotalGewicht += Me.GesamtGewicht
-        r_bedarfsListe.SummeHalteHaken += Me.AnzahlBefestigungen
+        r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.AnzahlBefestigungen
 
     End Sub
 

@@ -65,7 +65,7 @@ Namespace welvinex.Modulfeld
 			r_bedarfsListe.AnzahlVerbinder += Me.AnzahlVerbinder
 
 			'Dachhaken in die Liste einsetzen
-			r_bedarfsListe.AnzahlDachhaken += Me.AnzahlDachhaken
+			r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.AnzahlDachhaken
 
 		End Sub
 

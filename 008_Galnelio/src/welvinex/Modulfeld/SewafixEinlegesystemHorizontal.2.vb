@@ -162,17 +162,17 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     ' Unlike the fixing search, there is no margin here. A structure element must
                     ' overlap the field by at least 1 cm. Example: ModulfeldLinks_m 2.5 means
                     ' Rechts_cm must be at least 251.
-                    If DK.Rechts_cm - 1 >= Me.ModulfeldLinks_m * 100 Then
-                        If Me.ModulfeldRechts_m * 100 >= DK.Links_cm + 1 Then
-                            If DK.IstSenkrecht Then
+                    If DK.right_cm - 1 >= Me.ModulfeldLinks_m * 100 Then
+                        If Me.ModulfeldRechts_m * 100 >= DK.left_cm + 1 Then
+                            If DK.IstVertikal Then
                                 DkUnter.Add(DK)
                             End If
                         End If
                     End If
                 Else
-                    If DK.Unten_cm(True) - 1 >= Me.ModulfeldOben_m * 100 Then
-                        If Me.ModulfeldUnten_m * 100 >= DK.Oben_cm(True) + 1 Then
-                            If DK.IstWaagerecht Then
+                    If DK.Bottom_cm(True) - 1 >= Me.ModulfeldOben_m * 100 Then
+                        If Me.ModulfeldUnten_m * 100 >= DK.top_cm(True) + 1 Then
+                            If DK.istHorizontal Then
                                 DkUnter.Add(DK)
                             End If
                         End If
@@ -209,17 +209,17 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     ' The field range is widened by DachKonstruktionenMinRand_cm on both sides.
                     ' The -1/+1 demands a real overlap of at least 1 cm. Example: field left 2 m
                     ' and margin 10 cm give a limit of 190 cm, so Rechts_cm must be at least 191.
-                    If DK.Rechts_cm - 1 >= Me.ModulfeldLinks_m * 100 - Me.DachKonstruktionenMinRand_cm Then
-                        If Me.ModulfeldRechts_m * 100 + Me.DachKonstruktionenMinRand_cm >= DK.Links_cm + 1 Then
-                            If DK.IstSenkrecht Then
+                    If DK.right_cm - 1 >= Me.ModulfeldLinks_m * 100 - Me.DachKonstruktionenMinRand_cm Then
+                        If Me.ModulfeldRechts_m * 100 + Me.DachKonstruktionenMinRand_cm >= DK.left_cm + 1 Then
+                            If DK.IstVertikal Then
                                 DkUnter.Add(DK)
                             End If
                         End If
                     End If
                 Else
-                    If DK.Unten_cm(True) - 1 >= Me.ModulfeldOben_m * 100 - Me.DachKonstruktionenMinRand_cm Then
-                        If Me.ModulfeldUnten_m * 100 + Me.DachKonstruktionenMinRand_cm >= DK.Oben_cm(True) + 1 Then
-                            If DK.IstWaagerecht Then
+                    If DK.Bottom_cm(True) - 1 >= Me.ModulfeldOben_m * 100 - Me.DachKonstruktionenMinRand_cm Then
+                        If Me.ModulfeldUnten_m * 100 + Me.DachKonstruktionenMinRand_cm >= DK.top_cm(True) + 1 Then
+                            If DK.istHorizontal Then
                                 DkUnter.Add(DK)
                             End If
                         End If

@@ -74,13 +74,13 @@ Partial Public Class WasefixEinlegeSystemVertikal
     Private ReadOnly Property AbstandDK_cm As Double
         Get
             If Me.DachKonstruktionenAusrichtungVertikal Then
-                If Me.Montagesystem.HatVertikaleDkMasse Then
-                    Return CDbl(Me.Montagesystem.AbstandDkVertikal_cm)
+                If Me.DatenZeichnung.AbweichendeMasseVertikal Then
+                    Return CDbl(Me.DatenZeichnung.AbstandDkVertikal_cm)
                 Else
-                    Return CDbl(Me.Montagesystem.AbstandDk_cm)
+                    Return CDbl(Me.DatenZeichnung.AbstandDk_cm)
                 End If
             End If
-            Return CDbl(Me.Montagesystem.AbstandDk_cm)
+            Return CDbl(Me.DatenZeichnung.AbstandDk_cm)
         End Get
     End Property
 
@@ -90,13 +90,13 @@ Partial Public Class WasefixEinlegeSystemVertikal
     Private ReadOnly Property BreiteDK_cm As Double
         Get
             If Me.DachKonstruktionenAusrichtungVertikal Then
-                If Me.Montagesystem.HatVertikaleDkMasse Then
-                    Return CDbl(Me.Montagesystem.BreiteDkVertikal_cm)
+                If Me.DatenZeichnung.AbweichendeMasseVertikal Then
+                    Return CDbl(Me.DatenZeichnung.BreiteDkVertikal_cm)
                 Else
-                    Return CDbl(Me.Montagesystem.BreiteDk_cm)
+                    Return CDbl(Me.DatenZeichnung.BreiteDk_cm)
                 End If
             End If
-            Return CDbl(Me.Montagesystem.BreiteDk_cm)
+            Return CDbl(Me.DatenZeichnung.BreiteDk_cm)
         End Get
     End Property
 
@@ -152,7 +152,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
     Private Sub setzeGrundSchienen()
 
         ' Either base rails follow the filtered roof constructions or they are laid out freely.
-        If Me.Montagesystem.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
+        If Me.DatenZeichnung.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
             Dim GrundSchienenDK As New List(Of Dachkonstruktion)
             For Each Dk In Me.DachKonstruktionen
                 If DachKonstruktionenAusrichtungVertikal Then
@@ -194,7 +194,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
 
         ' Must test the same condition as setzeGrundSchienen, because points are set on the
         ' constructions only when the base rails run along them.
-        If Me.Montagesystem.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
+        If Me.DatenZeichnung.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
 
             ' Es müssen die Punkt auf den DKs gesetzt werden.
             GestellsystemFunktionen.setzeBefestigungspunkteFreiAufDk(
