@@ -151,7 +151,7 @@ Namespace Welvotia.Modulfeld
 
             For index As Int32 = 0 To l_anzahlBuegel
                 Dim vabst_cm As Single = CType(Me.Rechts_m * 100, Single)
-                Dim habst_cm As Single = CType((Me.Unten_m - Me.Gestellsystem.ModulAbmessungEffektiv_m.Height * index) * 100, Single)
+                Dim habst_cm As Single = CType((Me.Unten_m - Me.Gestellsystem.ModulAbmessungEffektiv_m(Me.ModulausrichtungHochkant).Height * index) * 100, Single)
                 l_Buegel.Add(builtItem(New PointF(vabst_cm, habst_cm - 1), New SizeF(1, 1)))
             Next
 
@@ -190,7 +190,7 @@ Namespace Welvotia.Modulfeld
             ' horizontal gap further left. For example, with Rechts_m 10, width 1 and gap 0.02,
             ' index 0 lies at 1002.2 and index 1 at 900.2, before the +1 offset.
             For index As Int32 = 0 To l_anzahlBuegel
-                Dim vabst_cm As Single = CType((Me.Rechts_m + 0.022 - (Me.Gestellsystem.ModulAbmessungEffektiv_m.Width + Convert.ToSingle(Me.Gestellsystem.HorizontalAbstand_m)) * index) * 100, Single)
+                Dim vabst_cm As Single = CType((Me.Rechts_m + 0.022 - (Me.Gestellsystem.ModulAbmessungEffektiv_m(Me.ModulausrichtungHochkant).Width + Convert.ToSingle(Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant))) * index) * 100, Single)
                 Dim habst_cm As Single = CType(Me.Unten_m * 100, Single)
                 l_Buegel.Add(builtItem(New PointF(vabst_cm + 1, habst_cm), New SizeF(1, 1)))
             Next

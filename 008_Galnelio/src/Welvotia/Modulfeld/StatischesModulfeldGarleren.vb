@@ -86,7 +86,7 @@ Namespace Welvotia.Modulfeld
 			' CInt rounds half to even, so an X_mm of 1005 adds 502, not 503.
 			r_bedarfsListe.KleinsteXBelegtePosition += CInt(X_mm / 2)
 
-			DirectCast(r_roofElemente.parentRoof, PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m.Add(New PointF(CSng(Breite_m), CSng(Höhe_m)))
+			DirectCast(r_roofElemente.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m.Add(New PointF(CSng(Breite_m), CSng(Höhe_m)))
 
 			' The corner points below are measured from these two values: x from the smallest x
 			' and y downward from the largest y.
@@ -95,15 +95,15 @@ Namespace Welvotia.Modulfeld
 			r_roofElemente.erzeugeMinXundMaxY_mm(niedrigsterPunkt, höchsterPunkt)
 
 			' The list is created on first use so that every field can append its outline.
-			If DirectCast(r_roofElemente.parentRoof, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen Is Nothing Then
-				DirectCast(r_roofElemente.parentRoof, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen = New List(Of Galnelio.Dachzeichnung.Data.Item)
+			If DirectCast(r_roofElemente.parentRoof.DatenZeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen Is Nothing Then
+				DirectCast(r_roofElemente.parentRoof.DatenZeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen = New List(Of Galnelio.Dachzeichnung.Data.Item)
 			End If
-			DirectCast(r_roofElemente.parentRoof, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen.Add(erzeugeEckpunkteModulfeld(niedrigsterPunkt, höchsterPunkt))
+			DirectCast(r_roofElemente.parentRoof.DatenZeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachabmessungen.Add(erzeugeEckpunkteModulfeld(niedrigsterPunkt, höchsterPunkt))
 
 			' The arrow positions are added only when the parent is this drawing type.
-			If TypeOf r_roofElemente.parentRoof Is PVscout.Dachzeichnung.DatenDachzeichnung Then
-				DirectCast(r_roofElemente.parentRoof, PVscout.Dachzeichnung.DatenDachzeichnung).PosHorizontalePfeile.AddRange(getPosHorizontalePfeile())
-				DirectCast(r_roofElemente.parentRoof, PVscout.Dachzeichnung.DatenDachzeichnung).PosVertikalePfeile.AddRange(getPosVertikalePfeile())
+			If TypeOf r_roofElemente.parentRoof.DatenZeichnung Is PVscout.Dachzeichnung.DatenDachzeichnung Then
+				DirectCast(r_roofElemente.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).PosHorizontalePfeile.AddRange(getPosHorizontalePfeile())
+				DirectCast(r_roofElemente.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).PosVertikalePfeile.AddRange(getPosVertikalePfeile())
 			End If
 
 		End Sub
