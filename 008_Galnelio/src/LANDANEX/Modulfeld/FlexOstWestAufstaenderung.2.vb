@@ -23,7 +23,7 @@ Namespace LANDANEX.Modulfeld
         ' 29.07.2016 Setzen der Schienen an Modulposition in der Waagrechten 
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
         Sub setzeModulschienen()
-            setzeModulschienen(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.getHorizontalAbstand(), CType(Me.RoofElemente, RoofElemente), Me.skalierungsFaktor)
+            setzeModulschienen(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant), CType(Me.RoofElemente, RoofElemente), Me.skalierungsFaktor)
         End Sub
 
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++

@@ -10,6 +10,17 @@ Partial Public Class FlexOstWestAufstaenderung
 
 #Region "Methoden Bodenschienen"
 
+    ' Eckpunkte des Modulfeldes (Pixel) und die geodätischen Höhen (cm), die setzeBodenschienen setzt.
+    Private ecke_links_oben As Point
+    Private ecke_rechts_oben As Point
+    Private ecke_links_unten As Point
+    Private ecke_rechts_unten As Point
+    Private geodaetischeHoeheModulOben As Single
+    Private geodaetischeHoeheBodenschieneOben As Single
+    Private geodaetischeHoeheBodenschieneUnten As Single
+    Private _y_schiene_ober_pixel As Single
+    Private _y_schiene_unter_pixel As Single
+
 
 #Region "setzeBodenschienen"
 

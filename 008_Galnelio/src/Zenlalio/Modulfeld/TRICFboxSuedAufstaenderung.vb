@@ -124,7 +124,7 @@ Namespace Zenlalio.Modulfeld
                     For Each teilReihe In reihe
                         ' The length is divided by 1000, then by 1.65, and rounded up. For
                         ' example, 5000 gives 3.03, which becomes 4. A length of 0 gives 0.
-                        _anzahlRueckwand += CInt(Math.Ceiling(teilReihe.Laenge / 1000.0 / 1.65))
+                        _anzahlRueckwand += CInt(Math.Ceiling(teilReihe.Laenge_mm / 1000.0 / 1.65))
                     Next
                 Next
                 Return _anzahlRueckwand

@@ -209,14 +209,14 @@ Namespace Zenlalio.Modulfeld
                                    DachKonstruktionen,
                                    MaximaleBreite_m,
                                    MaximaleHoehe_m,
-                                   Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiterDimension_m(ModulausrichtungHochkant),
+                                   Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(ModulausrichtungHochkant),
                                    Me.Gestellsystem.Dimension_1_m(ModulausrichtungHochkant),
                                    BreiteDK_cm,
                                    Me.Gestellsystem.SchienenbreiteZweindimensional_m,
                                    Gestellsystem.FirstRoofRailHeight_cm,
                                    Me.Gestellsystem.Dimension_1_m(ModulausrichtungHochkant),
                                    Me.Gestellsystem.Dimension_2_m(ModulausrichtungHochkant),
-                                   Me.Gestellsystem.SchienenbreiteZweidimensional_m,
+                                   Me.Gestellsystem.SchienenbreiteZweindimensional_m,
                                    Gestellsystem.MaxAbstandbisDK_cm, DachKonstruktionenAusrichtungVertikal, Skalierungsfaktor, RoofElemente,
                                    Gestellsystem.BefestigungsartDachkonstruktion, ModulausrichtungHochkant, GetNeigung)
         End Sub
