@@ -4,9 +4,11 @@ Namespace Galnelio.Interface.Berechnung
 
     ''' <summary>
     ''' Ein zusammenhaengendes Modulfeld auf dem Dach, auf das ein Gestellsystem gelegt wird
-    ''' (umgesetzt von PVscout.Gestellsystem.StatischesModulfeld).
+    ''' (umgesetzt von PVscout.Gestellsystem.StatischesModulfeld). Es ist zugleich das Modulfeld,
+    ''' das das Gestellsystem über IGestellsystem.IModulfeld liefert.
     ''' </summary>
     Public Interface IModulFeld
+        Inherits Galnelio.Interface.Gestellsystem.IModulfeld
 
         Sub setzeGestellsystem()
         Sub setzeGestellsystemInRoofelemente(ByRef r_roofElemente As Galnelio.Dachzeichnung.RoofElemente, ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
