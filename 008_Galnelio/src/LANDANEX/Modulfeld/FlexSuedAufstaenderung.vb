@@ -240,7 +240,7 @@ Partial Public Class FlexSuedAufstaenderung
 
                 ' Each call gives every module a new Ballastierung and replaces any ballast it
                 ' held before.
-                aktuellesModul.Ballast = ballast
+                aktuellesModul.Ballastierung = ballast
             Next
         Next
 

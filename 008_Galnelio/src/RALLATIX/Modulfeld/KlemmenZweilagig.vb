@@ -39,7 +39,7 @@ Namespace RALLATIX.Modulfeld
                     'keine Dachkonstruktion -> keine Elemente erzeugen
                     For Each M As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                         'Module als fehlerhaft markieren
-                        M.Fehlerhaft = True
+                        M.HasError = True
                     Next
                 End If
             Catch ex As Exception
@@ -148,7 +148,7 @@ Namespace RALLATIX.Modulfeld
 
             'verlängerte Module sind nicht mehr fehlerhaft
             For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
-                X_.Fehlerhaft = False
+                X_.HasError = False
             Next
 
             ' The rails may have changed, so the fixing points are discarded and rebuilt from

@@ -256,7 +256,7 @@ Namespace Renvotro.Modulfeld
                 For Each rModul As Controls.PVModul In r_roofElemente.ListePVModule
                     ' Modules are matched by ElementID. Only the first roof module with that ID
                     ' receives the fastening, and the loop stops there.
-                    If modul.ElementID = rModul.ElementID Then
+                    If modul.ID = rModul.ID Then
                         ' Only Modulbefestigung is carried over into the roof element's module
                         ' object.
                         rModul.Modulbefestigung = modul.Modulbefestigung

@@ -18,8 +18,8 @@ Namespace Welvotia.Modulfeld
                 For Each l_Firstblech As Controls.Verblechung In Me.Firstbleche
                     ' The 5-unit insets stop sheets that merely share an edge from counting as
                     ' overlapping.
-                    If (liegtZwischen(l_Blech.Links, l_Blech.Rechts, l_Firstblech.Links + 5) OrElse liegtZwischen(l_Blech.Links, l_Blech.Rechts, l_Firstblech.Rechts - 5)) _
-                        AndAlso (liegtZwischen(l_Blech.Oben, l_Blech.Unten, l_Firstblech.Oben + 5) OrElse liegtZwischen(l_Blech.Oben, l_Blech.Unten, l_Firstblech.Oben - 5)) Then
+                    If (liegtZwischen(l_Blech.Left_cm, l_Blech.Right_cm, l_Firstblech.Left_cm + 5) OrElse liegtZwischen(l_Blech.Left_cm, l_Blech.Right_cm, l_Firstblech.Right_cm - 5)) _
+                        AndAlso (liegtZwischen(l_Blech.Top_cm, l_Blech.Bottom_cm, l_Firstblech.Top_cm + 5) OrElse liegtZwischen(l_Blech.Top_cm, l_Blech.Bottom_cm, l_Firstblech.Top_cm - 5)) Then
                         ' Both the ridge sheet and the side sheet are queued. A ridge sheet
                         ' overlapping several side sheets is queued once for each of them.
                         l_SeitenBleche.Add(l_Firstblech)
@@ -75,8 +75,8 @@ Namespace Welvotia.Modulfeld
                 For Each l_Seite As Controls.Verblechung In Seitenbleche
                     ' Vertically, only the side sheet's top edge, moved 5 down, has to fall inside
                     ' the apron band.
-                    If (liegtZwischen(l_traufe.Links, l_traufe.Rechts, l_Seite.Links + 5) OrElse liegtZwischen(l_traufe.Links, l_traufe.Rechts, l_Seite.Rechts - 5)) _
-                        AndAlso liegtZwischen(l_traufe.Oben, l_traufe.Unten, l_Seite.Oben + 5) Then
+                    If (liegtZwischen(l_traufe.Left_cm, l_traufe.Right_cm, l_Seite.Left_cm + 5) OrElse liegtZwischen(l_traufe.Left_cm, l_traufe.Right_cm, l_Seite.Right_cm - 5)) _
+                        AndAlso liegtZwischen(l_traufe.Top_cm, l_traufe.Bottom_cm, l_Seite.Top_cm + 5) Then
                         ' Only side sheets are queued, so eaves aprons are never removed here. A
                         ' side sheet crossing two aprons is queued twice.
                         l_Traufschuerzen.Add(l_Seite)
@@ -131,7 +131,7 @@ Namespace Welvotia.Modulfeld
                     OrElse l_tmp.artderverblechung = ArtDerVerblechung.Deckleste _
                     OrElse l_tmp.artderverblechung = ArtDerVerblechung.Seitenblech Then
 
-                    If l_tmp.ModulIDs.Contains(p_Modul.getID()) Then
+                    If l_tmp.ModulIDs.Contains(p_Modul.ID) Then
                         l_verblechung = l_tmp
                         Exit For
                     End If

@@ -155,7 +155,7 @@ Namespace Zenlalio.Modulfeld
                         ' A point belongs to a horizontal rail when its top lies in (Top,
                         ' Top+Height] and it does not start right of the rail. The lower bound is
                         ' strict, so a point exactly on the top edge is skipped.
-                        Dim BefestigungsunkteAufSchiene As Generic.List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = Me.BefestigungsPunkte.FindAll(Function(x) x.Top_cm > tmpSchiene.Top_cm AndAlso x.Top_cm <= tmpSchiene.Top_cm + tmpSchiene.Height_cm AndAlso x.Left_cm <= tmpSchiene.Right_cm)
+                        Dim BefestigungsunkteAufSchiene As Generic.List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = Me.BefestigungsPunkte.FindAll(Function(x) x.Top_cm > tmpSchiene.Top_cm AndAlso x.Top_cm <= tmpSchiene.Top_cm + tmpSchiene.RailSize.Height AndAlso x.Left_cm <= tmpSchiene.Right_cm)
                         Dim XKoordinatenSortiert As New Generic.List(Of Double)
                         For Each tmp In BefestigungsunkteAufSchiene
                             ' Only selected points count, measured at their centre (Left +
@@ -167,7 +167,7 @@ Namespace Zenlalio.Modulfeld
                     Else
                         ' This is the vertical case, with x and y swapped. A point exactly on the
                         ' left edge is skipped here.
-                        Dim BefestigungsunkteAufSchiene As Generic.List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = Me.BefestigungsPunkte.FindAll(Function(x) x.Left_cm > tmpSchiene.Left_cm AndAlso x.Left_cm <= tmpSchiene.Left_cm + tmpSchiene.Width_cm AndAlso x.Top_cm <= tmpSchiene.Bottom_cm)
+                        Dim BefestigungsunkteAufSchiene As Generic.List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = Me.BefestigungsPunkte.FindAll(Function(x) x.Left_cm > tmpSchiene.Left_cm AndAlso x.Left_cm <= tmpSchiene.Left_cm + tmpSchiene.RailSize.Width AndAlso x.Top_cm <= tmpSchiene.Bottom_cm)
                         Dim YKoordinatenSortiert As New Generic.List(Of Double)
                         For Each tmp In BefestigungsunkteAufSchiene
                             If tmp.Selected Then YKoordinatenSortiert.Add(tmp.Top_cm + tmp.PointSize * 0.5)

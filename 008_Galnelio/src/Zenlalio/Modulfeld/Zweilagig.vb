@@ -75,7 +75,7 @@ Partial Public Class Zweilagig
     ''' </summary>
     Public ReadOnly Property HakenProQm() As Double
         Get
-            Return Me.getHakenProQm()
+            Return Me.getHakenProQmTheoretisch()
         End Get
     End Property
 
@@ -226,7 +226,7 @@ Partial Public Class Zweilagig
         ' The modules just extended count as correct again, even if an earlier check had flagged
         ' them.
         For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listVorhandeneKonsolenJaa
-            pvm.istFehlerhaft = False
+            pvm.HasError = False
         Next
 
         ' Fixing points are emptied before slope and edge processing run again, so stale points
@@ -271,7 +271,7 @@ Partial Public Class Zweilagig
                 IstHaveAlleBefestigungenVorhanden()
             Else
                 For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
-                    pvm.istFehlerhaft = True
+                    pvm.HasError = True
                 Next
             End If
         Catch ex As Exception

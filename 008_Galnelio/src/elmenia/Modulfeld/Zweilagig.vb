@@ -122,7 +122,7 @@ Namespace elmenia.Modulfeld
 				' The first carrier rail decides the direction for all rails. With no rails, the
 				' landscape direction is assumed.
 				If ModultraegerSchienen.Count > 0 Then
-					inLandscapeRichtung = ModultraegerSchienen(0).isHorizontal
+					inLandscapeRichtung = ModultraegerSchienen(0).istHorizontal()
 				End If
 
 				' Modules without a holder are counted only when the rail direction matches the

@@ -32,7 +32,7 @@ Namespace welvinex.Modulfeld
                 ' With no roof construction nothing is placed, and every module is marked as
                 ' faulty.
                 For Each m As PVModul In PvModule
-                    m.Fehlerhaft = True
+                    m.HasError = True
                 Next
             End If
         End Sub
@@ -112,7 +112,7 @@ Namespace welvinex.Modulfeld
 
             ' Modules handled by the extension are no longer flagged as faulty.
             For Each m As PVModul In verlaengerbareModule
-                m.Fehlerhaft = False
+                m.HasError = False
             Next
 
             ' Only the fixing points are cleared before the rebuild, so none are added twice. The
@@ -218,7 +218,7 @@ Namespace welvinex.Modulfeld
 
         Public ReadOnly Property HakenProQm As Double
             Get
-                Return Me.getHakenProQm()
+                Return Me.getHakenProQmTheoretisch()
             End Get
         End Property
 
