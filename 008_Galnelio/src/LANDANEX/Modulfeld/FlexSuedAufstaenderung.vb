@@ -187,9 +187,9 @@ Partial Public Class FlexSuedAufstaenderung
                         If schluesseReihe = 0 OrElse schluesseReihe = 1 Then
                             keyIndex.Reihe = Renvotro.Gestellsystem.Ballastberechnung.Reihe.ErsteUndZweiteNordreihe
                             '0,00 m - 3,00 m
-                            If IstImBereich(0.0, 3.0, j) Then
+                            If HelperMathe.liegtZwischen(0.0, 3.0, j) Then
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
-                            ElseIf IstImBereich(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
+                            ElseIf HelperMathe.liegtZwischen(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
                             Else
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
@@ -204,9 +204,9 @@ Partial Public Class FlexSuedAufstaenderung
                         ' maxModuleProReihe.
                         keyIndex.Reihe = Renvotro.Gestellsystem.Ballastberechnung.Reihe.ErsteUndZweiteNordreihe
                         '0,00 m - 3,00 m
-                        If IstImBereich(0.0, 3.0, j) Then
+                        If HelperMathe.liegtZwischen(0.0, 3.0, j) Then
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
-                        ElseIf IstImBereich(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
+                        ElseIf HelperMathe.liegtZwischen(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
                         Else
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul

@@ -125,8 +125,8 @@ Namespace RALLATIX.Modulfeld
             For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In modulReiheKlemme
                 ' Each row module is looked up again by ID in this field, so the checks and flag
                 ' changes act on this field's own module instances.
-                r_modul = DirectCast(getModulNachId(modul_.ID), Galnelio.Dachzeichnung.Controls.PVModul)
-                If mussVerlaengertWerden(r_modul, p_Richtung) Then
+                r_modul = DirectCast(getModul(modul_.ID), Galnelio.Dachzeichnung.Controls.PVModul)
+                If istModulRelevantZumVerlaengern(r_modul, p_Richtung) Then
                     listeVerlaengern.Add(r_modul)
                 End If
             Next

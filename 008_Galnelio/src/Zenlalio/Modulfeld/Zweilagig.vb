@@ -199,8 +199,8 @@ Partial Public Class Zweilagig
 
         ' Only the modules collected into the right-hand list are checked for extension here.
         For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listPvmsRechts
-            Dim pvmTemp As Galnelio.Dachzeichnung.Controls.PVModul = DirectCast(Me.getPvModulVonID(pvm.ModulID), Galnelio.Dachzeichnung.Controls.PVModul)
-            If (Me.IstZuVerlaengern(pvmTemp, p_Richtung)) Then
+            Dim pvmTemp As Galnelio.Dachzeichnung.Controls.PVModul = DirectCast(Me.getModul(pvm.ModulID), Galnelio.Dachzeichnung.Controls.PVModul)
+            If (Me.istModulRelevantZumVerlaengern(pvmTemp, p_Richtung)) Then
                 listVorhandeneKonsolenJaa.Add(pvmTemp)
             End If
         Next

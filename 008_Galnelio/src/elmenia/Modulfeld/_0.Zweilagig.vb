@@ -212,8 +212,8 @@ Partial Public Class Zweilagig
         For Each pv1 As Galnelio.Dachzeichnung.Controls.PVModul In referenzModule
             ' The reference module is looked up again by ID, so the module instance held by this
             ' field is the one checked and extended.
-            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModulByID(pv1.ID)
-            If kannVerlaengertWerden(neuesModul, p_Richtung) Then
+            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModul(pv1.ID)
+            If istModulRelevantZumVerlaengern(neuesModul, p_Richtung) Then
                 neueModule.Add(neuesModul)
             End If
         Next

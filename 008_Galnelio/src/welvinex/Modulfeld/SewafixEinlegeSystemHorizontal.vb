@@ -100,7 +100,7 @@ Namespace welvinex.Modulfeld
             For Each r As PVModul In moduleGleicherKante
                 ' Each module is looked up by ID in this field, so the flags reset below belong to
                 ' this field's own instances.
-                Dim modul As PVModul = DirectCast(Me.getPvModul(r.ID), PVModul)
+                Dim modul As PVModul = DirectCast(Me.getModul(r.ID), PVModul)
                 If Me.Richtung_hat_kante_auf_seite(modul, p_Richtung) Then
                     verlaengerbareModule.Add(modul)
                 End If
