@@ -129,7 +129,7 @@ Partial Public Class StatischesModulfeldGarleren
 
                 Dim neue_dach_konstruktion As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.Zoom / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(lattung.Laenge / 10), 13))
 
-                neue_dach_konstruktion.Typ = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_QUERLATTUNG
+                neue_dach_konstruktion.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_QUERLATTUNG
                 neue_dach_konstruktion.Visible = True
                 neue_dach_konstruktion.BringToFront()
 
@@ -213,7 +213,7 @@ Partial Public Class StatischesModulfeldGarleren
 
                 Dim quer_lattung As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.Zoom / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(zwischen_raum / 10), 13))
 
-                quer_lattung.Typ = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_MITTELQUERLATTUNG
+                quer_lattung.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_MITTELQUERLATTUNG
                 quer_lattung.Visible = True
                 quer_lattung.BringToFront()
 

@@ -325,9 +325,9 @@ Namespace elmenia.Modulfeld
       MindestensEinrWegVorhanden = True
 
       ' bei Auflageschienen muss bei "Freies Dach" nix gemacht werden.
-      If Me.Stuetzschie AndAlso Me.DachKonstruktionen(0).Konstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.RoofElemente.FreesDach Then
+      If Me.Stuetzschie AndAlso Me.DachKonstruktionen(0).ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.RoofElemente.FreesDach Then
         MindestensEinrWegVorhanden = False
-      ElseIf Me.DachKonstruktionen(0).Konstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.Stuetzschie Then
+      ElseIf Me.DachKonstruktionen(0).ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.Stuetzschie Then
         MindestensEinrWegVorhanden = False
       End If
 
