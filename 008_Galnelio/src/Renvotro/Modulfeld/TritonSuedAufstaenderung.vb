@@ -224,7 +224,7 @@ Namespace Renvotro.Modulfeld
                         ' Two middle clamps go at each joint between neighbouring modules. For
                         ' example, a row of 5 modules gives (5 - 1) * 2 = 8. An empty row would
                         ' contribute -2.
-                        Anzahl += (PVModulAnzahlInReihe(mr.ModuleDerReihe) - 1) * 2
+                        Anzahl += (mr.AnzahlElemente - 1) * 2
                     Next
                 Next
                 Return Anzahl
@@ -239,7 +239,7 @@ Namespace Renvotro.Modulfeld
                     For Each mr As ModulReihe In Reihe
                         ' There is one support more than modules in the row. For example, 5
                         ' modules need 6 supports.
-                        Anzahl += (PVModulAnzahlInReihe(mr.ModuleDerReihe) + 1)
+                        Anzahl += (mr.AnzahlElemente + 1)
                     Next
                 Next
                 Return Anzahl

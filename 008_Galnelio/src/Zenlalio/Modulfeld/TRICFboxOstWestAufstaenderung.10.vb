@@ -27,8 +27,8 @@ Namespace Zenlalio.Modulfeld
                                                                              Order By y).ToDictionary(Function(gruppe) gruppe.y, Function(gruppe) gruppe.Group.ToList())
 
             einheitenNachReihen = (From einheit In PVGeneratorEinheiten
-                                   Order By CSng(einheit.Top)
-                                   Group By y = CSng(einheit.Top) Into Group
+                                   Order By CSng(einheit.Top_cm)
+                                   Group By y = CSng(einheit.Top_cm) Into Group
                                    Order By y).ToDictionary(Function(gruppe) gruppe.y, Function(gruppe) gruppe.Group.ToList())
 
             ' An empty PvModule gives no rows, so nothing is assigned and UebersichtBereiche stays

@@ -290,7 +290,7 @@ Namespace Zenlalio.Modulfeld
                     For Each mr As ModulReihe In modulreih
                         ' Two middle clamps sit on each gap between neighbouring modules in a row:
                         ' 5 modules give (5 - 1) * 2 = 8, and a single module gives none.
-                        summeMittelklemmen += (CInt(mr.ModuleDerReihe) - 1) * 2
+                        summeMittelklemmen += (CInt(mr.ModuleDerReihe.Count) - 1) * 2
                     Next
                 Next
 
@@ -305,7 +305,7 @@ Namespace Zenlalio.Modulfeld
                 For Each v As List(Of ModulReihe) In Me.ModulReihenVonOben.Values
                     For Each m As ModulReihe In v
                         ' A row of n modules stands on n + 1 supports: 5 modules need 6.
-                        summeStuetzen += (CInt(m.ModuleDerReihe) + 1)
+                        summeStuetzen += (CInt(m.ModuleDerReihe.Count) + 1)
                     Next
                 Next
                 Return summeStuetzen
