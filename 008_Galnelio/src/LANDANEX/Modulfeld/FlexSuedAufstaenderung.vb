@@ -235,7 +235,7 @@ Partial Public Class FlexSuedAufstaenderung
                 Dim ballast As PVscout.Gestellsystem.Renvotro.Ballastierung = New PVscout.Gestellsystem.Renvotro.Ballastierung()
                 ' Math.Round uses banker's rounding by default, so 12.34 becomes 12.3 and 12.25
                 ' becomes 12.2.
-                ballast.BerechneterBallastWert = Math.Round(modulBallast, 1)
+                ballast.Ballast_kg = Math.Round(modulBallast, 1)
                 ballast.Einbauort = Me.BallastEinzelmodulNachEinbauort(keyIndex)
 
                 ' Each call gives every module a new Ballastierung and replaces any ballast it

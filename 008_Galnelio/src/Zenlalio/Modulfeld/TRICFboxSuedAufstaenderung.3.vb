@@ -94,7 +94,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 powerzehrBallast.Ballast_kg = Math.Round(ballast_kg, 2)
                 powerzehrBallast.Beschriftung = Uebersetzung.getText("")
             End If
-            powerzehrBallast.Farbe = farbe
+            powerzehrBallast.KennzeichnungsFarbe = farbe
 
             PV.pwZehrBallast = powerzehrBallast
         Next

@@ -37,7 +37,7 @@ Namespace Zenlalio.Modulfeld
 						_f = Farbe.PVModulPseudo
 
 				End Select
-				_b.Farbe = _f
+				_b.KennzeichnungsFarbe = _f
 				_b.createTerminal(New PointFEx(26, -1))
 				' Replaces any earlier ballast record on the module.
 				_m.Ballastierung = _b
