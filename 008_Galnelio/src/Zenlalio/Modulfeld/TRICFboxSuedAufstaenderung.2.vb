@@ -87,7 +87,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
     End Function
     Private Sub setzeBodenschienen()
         ' Half the module width is passed as the horizontal spacing.
-        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor, Modulfeldbreite_m)
+        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor, Modulfeldbreite_m)
     End Sub
     Public Sub setzeBodenschienen(ByRef Schienen As List(Of Controls.Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of Controls.ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single, ByVal Modulfeldbreite_m As Double)
         '########## überlagern bzw. überschreiben
@@ -179,7 +179,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 If t_gruppierungNachReihen.Count = 1 Then
                     For Each bereich In t_gruppierungNachReihen
                         If bereich.Value.Count >= 2 Then
-                            Dim t_modul As Controls.PVModulTRICF = FindeModulWelchesMehrAufStuezteLiegt((From x1 In bereich.Value Order By x1.Links_cm).ToList, t_stuetze)
+                            Dim t_modul As Controls.PVModulTRICF = FindeModulWelchesMehrAufStuezteLiegt((From x1 In bereich.Value Order By x1.Left_cm).ToList, t_stuetze)
                             If t_modul Is Nothing = False Then
                                 t_modul.Stuetze = t_stuetze
                                 testmodulsetzen(t_modul)
@@ -260,7 +260,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Return t_ret
     End Function
     Private Sub setzeModulTraeger()
-        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor)
+        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor)
     End Sub
 End Class
 End Namespace
