@@ -223,12 +223,12 @@ Namespace Welvotia.Modulfeld
 
         Private Function builtItem(ByVal p_pos As PointF, ByVal p_size As SizeF) As Controls.Buegel
 
-            Dim l_hoehe As Single = firsthoeheKollektorCM(RoofElements)
-            ' CType throws InvalidCastException if RoofElements is not a RoofElemente.
-            Dim l_roofElemente As RoofElemente = CType(RoofElements, RoofElemente)
+            Dim l_hoehe As Single = firsthoeheKollektorCM(RoofElemente)
+            ' CType throws InvalidCastException if RoofElemente is not a RoofElemente.
+            Dim l_roofElemente As RoofElemente = CType(RoofElemente, RoofElemente)
             Dim l_verblechung As Controls.Buegel = New Controls.Buegel(p_pos, l_hoehe, l_roofElemente, p_size, BuegelVariante.HorizontalUndVertikal)
 
-            Me.RoofElements = l_roofElemente
+            Me.RoofElemente = l_roofElemente
 
 
             Return l_verblechung
