@@ -99,7 +99,7 @@ Partial Public Class Zweilagig
 #Region "Überschriebene Methoden"
 
     Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
-        GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, Me.IstAufständerung, Me.IstDreilagigeModulausrichtung, DachKonstruktionen(0), Me.Gestellsystem.IstAufständerung, New Decimal(RandAbstand), Me.RandAbschließenObenUntenRechtsLinks, Me.RoofElemente, Me.HakenProQmTheoretisch)
+        GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, Me.IstAufständerung, Me.IstDreilagigeModulausrichtung, DachKonstruktionen(0), Me.Gestellsystem.IstAufständerung, New Decimal(RandAbstand), Me.RandAbschließenObenUntenRechtsLinks, Me.RoofElemente, Me.getHakenProQmTheoretisch())
     End Sub
 
     Protected Overrides Function getHakenProQmTheoretisch() As Double

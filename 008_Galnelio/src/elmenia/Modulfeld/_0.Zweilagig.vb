@@ -238,10 +238,10 @@ Partial Public Class Zweilagig
             pv.CanSetPvmsItemsNow = False
         Next
 
-        ' The points are cleared first because setzeBefestigungsPunkte adds to the list, and old
+        ' The points are cleared first because setzeBefestigungsmittel adds to the list, and old
         ' points would otherwise stay alongside the new ones.
         BefestigungsPunkte.Clear()
-        setzeBefestigungsPunkte()
+        setzeBefestigungsmittel()
         setzeSchienenAuflastschienen()
 
     End Sub
@@ -285,7 +285,7 @@ Partial Public Class Zweilagig
                               Einstellungen.Raster, _
                               Me.Konsolenausrichtung)
 
-                setzeBefestigungsPunkte()
+                setzeBefestigungsmittel()
                 setzeSchienenAuflastschienen()
                 EndeSetzeGestellsystem()
                 ' This return means the loop below runs only when there is no roof construction.
