@@ -75,7 +75,7 @@ Partial Public Class Zweilagig
     ''' </summary>
     Public ReadOnly Property HakenProQm() As Double
         Get
-            Return Me.getHakenProQm()
+            Return Me.getHakenProQmTheoretisch()
         End Get
     End Property
 
@@ -99,7 +99,7 @@ Partial Public Class Zweilagig
 #Region "Überschriebene Methoden"
 
     Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
-        GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, Me.IstAufständerung, Me.IstDreilagigeModulausrichtung, DachKonstruktionen(0), Me.Gestellsystem.IstAufständerung, New Decimal(RandAbstand), Me.RandAbschließenObenUntenRechtsLinks, Me.RoofElemente, Me.HakenProQmTheoretisch)
+        GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, Me.IstAufständerung, Me.IstDreilagigeModulausrichtung, DachKonstruktionen(0), Me.Gestellsystem.IstAufständerung, New Decimal(RandAbstand), Me.RandAbschließenObenUntenRechtsLinks, Me.RoofElemente, Me.getHakenProQmTheoretisch())
     End Sub
 
     Protected Overrides Function getHakenProQmTheoretisch() As Double
@@ -199,8 +199,8 @@ Partial Public Class Zweilagig
 
         ' Only the modules collected into the right-hand list are checked for extension here.
         For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listPvmsRechts
-            Dim pvmTemp As Galnelio.Dachzeichnung.Controls.PVModul = DirectCast(Me.getPvModulVonID(pvm.ModulID), Galnelio.Dachzeichnung.Controls.PVModul)
-            If (Me.IstZuVerlaengern(pvmTemp, p_Richtung)) Then
+            Dim pvmTemp As Galnelio.Dachzeichnung.Controls.PVModul = DirectCast(Me.getModul(pvm.ModulID), Galnelio.Dachzeichnung.Controls.PVModul)
+            If (Me.istModulRelevantZumVerlaengern(pvmTemp, p_Richtung)) Then
                 listVorhandeneKonsolenJaa.Add(pvmTemp)
             End If
         Next
@@ -226,7 +226,7 @@ Partial Public Class Zweilagig
         ' The modules just extended count as correct again, even if an earlier check had flagged
         ' them.
         For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In listVorhandeneKonsolenJaa
-            pvm.istFehlerhaft = False
+            pvm.HasError = False
         Next
 
         ' Fixing points are emptied before slope and edge processing run again, so stale points
@@ -271,7 +271,7 @@ Partial Public Class Zweilagig
                 IstHaveAlleBefestigungenVorhanden()
             Else
                 For Each pvm As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
-                    pvm.istFehlerhaft = True
+                    pvm.HasError = True
                 Next
             End If
         Catch ex As Exception
@@ -291,7 +291,7 @@ Partial Public Class Zweilagig
         r_bedarfsListe.SummeModule += Me.AnzahlModule
         r_bedarfsListe.TotalLaenge += Me.TotalLaenge
         r_bedarfsListe.TotalGewicht += Me.GesamtGewicht
-        r_bedarfsListe.SummeHalteHaken += Me.AnzahlBefestigungen
+        r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.AnzahlBefestigungen
 
     End Sub
 
