@@ -239,17 +239,17 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 ' A tilt outside 1 to 90 counts as unset. The project's tilt is used only if it is
                 ' above 1, so a tilt of exactly 1 falls back to the preset.
                 If AktuellesProjekt IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem.Neigungswinkel > 1 Then
-                    DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
                 Else
-                    DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(Voreinstellung.Neigungswinkel)
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Voreinstellung.Neigungswinkel)
                 End If
             Catch exp As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec("Konnte Gestellauslastung nicht berechnen")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("Konnte Gestellauslastung nicht berechnen")
             End Try
         Else
             ' NumericUpDown.Value throws ArgumentOutOfRangeException for a value outside its
             ' Minimum and Maximum.
-            DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(Gestellsystem.Neigungswinkel)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Gestellsystem.Neigungswinkel)
         End If
 
         ' SingleFix always disables the screw. For other types the checkbox changes only when an

@@ -137,18 +137,18 @@ Partial Public Class UserGestellsystemIXRATEC
                 Try
                     If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
                         If getAktuellesDach().Gestellsystem.Winkel > 1 Then
-                            CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = getAktuellesDach().Gestellsystem.Winkel
+                            CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.Winkel
                             ' Leaves the whole method, which is safe only while the angle stays
                             ' the last step.
                             Exit Sub
                         End If
                     End If
-                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = StandardNeigungswinkel
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = StandardNeigungswinkel
                 Catch ex As Exception
-                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = CDec("")
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
                 End Try
             Else
-                CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = gestellsystem.Winkel
+                CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = gestellsystem.Winkel
             End If
         End With
     End Sub

@@ -179,20 +179,20 @@ Partial Public Class UserGestellsystemLanvotra
 
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
                     If getAktuellesDach().Gestellsystem.Neigung > 1 Then
-                        DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(getAktuellesDach().Gestellsystem.Neigung)
+                        DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(getAktuellesDach().Gestellsystem.Neigung)
                         ' Leaving here skips nothing, since the tilt is the last step.
                         Exit Sub
                     End If
                 End If
 
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(StandardNeigung)
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(StandardNeigung)
 
             Catch ex As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec("")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
 
         Else
-            DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(g.Neigung)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(g.Neigung)
         End If
 
     End Sub

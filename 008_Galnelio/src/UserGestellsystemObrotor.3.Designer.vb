@@ -17,11 +17,11 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents comboBallastEinschalten As ComboBoxLanguage
     Friend WithEvents labBallastEinschalten As LabelLanguage
     Friend WithEvents labKabelMeldungsText As LabelLanguage
-    Friend WithEvents tb_Kabel_AnzahlKabelklemmen As TextLabelUnitConverterLanguage
-    Friend WithEvents tb_Kabel_AnzahlDeckel As TextLabelUnitConverterLanguage
-    Friend WithEvents tb_Kabel_AnzahlReihenverbinder1020 As TextLabelUnitConverterLanguage
-    Friend WithEvents tb_Kabel_AnzahlReihenverbinder680 As TextLabelUnitConverterLanguage
-    Friend WithEvents tb_Kabel_AnzahlReihenverbinder380 As TextLabelUnitConverterLanguage
+    Friend WithEvents tb_Kabel_AnzahlKabelklemmen As TextboxDescValueUnitConverterLanguage
+    Friend WithEvents tb_Kabel_AnzahlDeckel As TextboxDescValueUnitConverterLanguage
+    Friend WithEvents tb_Kabel_AnzahlReihenverbinder1020 As TextboxDescValueUnitConverterLanguage
+    Friend WithEvents tb_Kabel_AnzahlReihenverbinder680 As TextboxDescValueUnitConverterLanguage
+    Friend WithEvents tb_Kabel_AnzahlReihenverbinder380 As TextboxDescValueUnitConverterLanguage
     Friend WithEvents RegisterControlAuslegung As Galnelio.Controls.Navigation.Registerkarten
 
 End Class

@@ -212,23 +212,23 @@ Partial Public Class UserGestellsystemRALLATIX
 
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.Anstellwinkel > 1 Then
 
-                    Parent.nudAnstellwinkel.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
+                    Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
 
                 Else
 
-                    Parent.nudAnstellwinkel.Value = StandardAnstellwinkel()
+                    Parent.numSonnenEinfallwinkel_grad.Value = StandardAnstellwinkel()
 
                 End If
 
             Catch ex As Exception
 
-                Parent.nudAnstellwinkel.Value = CDec("")
+                Parent.numSonnenEinfallwinkel_grad.Value = CDec("")
 
             End Try
 
         Else
 
-            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel_grad
+            Parent.numSonnenEinfallwinkel_grad.Value = gs.Anstellwinkel_grad
 
         End If
 
@@ -318,12 +318,12 @@ Partial Public Class UserGestellsystemRALLATIX
 
             End If
 
-            If Parent.nudAnstellwinkel.Enabled Then
+            If Parent.numSonnenEinfallwinkel_grad.Enabled Then
 
                 ' CInt rounds half to even, so 30.5 becomes 30 and 31.5 becomes 32. The angle is
                 ' only taken while the control is enabled; otherwise the default from the new
                 ' system stays.
-                gs.Anstellwinkel_grad = CInt(Parent.nudAnstellwinkel.Value)
+                gs.Anstellwinkel_grad = CInt(Parent.numSonnenEinfallwinkel_grad.Value)
 
             End If
 

@@ -145,15 +145,15 @@ Partial Public Class UserGestellsystem
         If gS.AutoWinkel < 1 Or gS.AutoWinkel > 90 Then
             Try
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem.AutoWinkel > 1 Then
-                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
                 Else
-                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
                 End If
             Catch ex As Exception
-                DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = CDec("")
+                DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
         Else
-            DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(gS.AutoWinkel)
+            DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(gS.AutoWinkel)
         End If
 
         ' Runs last so that it overrides the visibility set by the type branches. Hooks are also

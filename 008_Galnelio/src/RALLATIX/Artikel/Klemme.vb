@@ -24,6 +24,15 @@ Namespace RALLATIX.Artikel
     Private m_KlemmenArt As Galnelio.Typ.KlemmenArt
     Private m_Eloxiert As Boolean
 
+    Private Const c_XmlTag_Klemme As String = "Klemme"
+    Private Const c_XmlTag_Klemme_MinModulDicke_mm As String = "MinModulDicke_mm"
+    Private Const c_XmlTag_Klemme_MaxModulDicke_mm As String = "MaxModulDicke_mm"
+    Private Const c_XmlTag_Klemme_MitErdung As String = "MitErdung"
+    Private Const c_XmlTag_Klemme_AbstandPVModule_mm As String = "AbstandPVModule_mm"
+    Private Const c_XmlTag_Klemme_RahmenArt As String = "RahmenArt"
+    Private Const c_XmlTag_Klemme_KlemmenArt As String = "KlemmenArt"
+    Private Const c_XmlTag_Klemme_ModulAusfuehrungEloxiert As String = "ModulAusfuehrungEloxiert"
+
     ''' <summary>
     ''' Reads one clamp element into this instance. An empty element is consumed and leaves every
     ''' field at its current value.

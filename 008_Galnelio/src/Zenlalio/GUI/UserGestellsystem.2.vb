@@ -281,18 +281,18 @@ Partial Public Class UserGestellsystem
             Try
                 If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz IsNot Nothing AndAlso PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem IsNot Nothing Then
                     If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung > 1 Then
-                        CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung)
+                        CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung)
                         ' Returning here is only possible because the tilt is the last step of the
                         ' method.
                         Exit Sub
                     End If
                 End If
-                CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(PVscout.Dachzeichnung.BaseGestellsystem.StandardNeigung)
+                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(PVscout.Dachzeichnung.BaseGestellsystem.StandardNeigung)
             Catch ex As Exception
-                CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec("")
+                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
         Else
-            CType(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(gestellsystem.Neigung)
+            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(gestellsystem.Neigung)
         End If
 
     End Sub

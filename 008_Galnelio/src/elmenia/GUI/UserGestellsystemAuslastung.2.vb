@@ -176,15 +176,15 @@ Partial Public Class UserGestellsystemAuslastung
         If myElmenia.Neigung < 1 Or myElmenia.Neigung > 90 Then
             Try
                 If ProjektVerwaltung.AktuellesProjekt IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung > 1 Then
-                    CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
+                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
                 Else
-                    CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(Einstellungen.StandardNeigung)
+                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Einstellungen.StandardNeigung)
                 End If
             Catch ex As Exception
-                CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec("30")
+                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("30")
             End Try
         Else
-            CType(Me.ParentForm, FrmGestellsystem).nudNeigung.Value = CDec(myElmenia.Neigung)
+            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(myElmenia.Neigung)
         End If
 
         If Me.cbHaken.Enabled Then
