@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemIXRATEC
         Dim schienentyp As IXRATEC.Typ.Schienentyp = CType(comboTraegerProfilArt.SelectedItem, IXRATEC.Typ.Schienentyp)
         'Bild des Trägerprofils updaten
         Me.setBildVonArtikel(getHersteller(), schienentyp.Artikelnummer, pbTraegerprofil)
-        Dim abstandBFM_m As Double = CDbl(getAktuelleDachzeichnung().AbstandBFM_cm / 100)
+        Dim abstandBFM_m As Double = CDbl(getAktuellesDach().AbstandBFM_cm / 100)
         'Auslastung neu berechnen
         BerechneAuslastungSchienen(CDec(abstandBFM_m))
     End Sub
@@ -32,7 +32,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Sub BerechneAuslastungSchienen(ByVal abstandBFM_m As Decimal)
 
         Dim project As Projekt = ModPVscout.g_projekt
-        Dim dachZeichnung As DatenDachzeichnung = CType(getAktuelleDachzeichnung(), DatenDachzeichnung)
+        Dim dachZeichnung As DatenDachzeichnung = CType(getAktuellesDach(), DatenDachzeichnung)
 
         ' Item1 holds the snow load and Item2 the wind load, both in kN/m².
         Dim lastenSchneeWind As Tuple(Of Decimal, Decimal) = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(project, dachZeichnung)

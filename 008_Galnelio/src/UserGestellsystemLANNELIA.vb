@@ -217,7 +217,7 @@ Partial Public Class UserGestellsystemLANNELIA
     ''' This is the form set from outside, not the Windows Forms parent control; it is Nothing until
     ''' assigned, and both interface methods read it.
     ''' </summary>
-    Public Shadows Property Parent As FrmGestellsystem
+    Public Shadows Property Parent As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
         Get
             Return m_Parent
         End Get

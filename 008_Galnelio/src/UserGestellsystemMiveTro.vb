@@ -55,7 +55,7 @@ Partial Public Class UserGestellsystemMiveTro
 
 #Region "Methods"
 
-    Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem
+    Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements Galnelio.IUserGestellsystemTyp.erstelleGestellsystemVonGUI
         Dim l_MiveTroGestellsystem As New PVscout.BaseGestellsystem.MiveTro
 
         Dim l_DatenDZ As DatenDachzeichnung = CType(DatenDachzeichnung.getInstanz(), DatenDachzeichnung)
@@ -257,7 +257,7 @@ Partial Public Class UserGestellsystemMiveTro
         Next
     End Sub
 
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
 
     End Sub
 

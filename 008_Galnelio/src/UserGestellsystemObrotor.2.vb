@@ -184,7 +184,7 @@ Partial Public Class UserGestellsystemObrotor
     ''' Refills the tilt list for the current frame type. Zero, a missing parent or a missing roof
     ''' type leaves the list unchanged.
     ''' </summary>
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
         If (p_Winkel <> 0) Then
             If (Me.Parent Is Nothing) Then
                 Return

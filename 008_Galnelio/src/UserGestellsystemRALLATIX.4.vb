@@ -48,7 +48,7 @@ Partial Class UserGestellsystemRALLATIX
         ' table, so the table chosen depends on the module frame.
         boolEinfeldträger = True
 
-        tmpDachzeichnung = ModPVscout.getAktuelleDachzeichnung
+        tmpDachzeichnung = ModPVscout.getAktuellesDach
 
         If TypeOf tmpDachzeichnung.Modul Is Galnelio.Artikel.PVModul Then
             If CType(tmpDachzeichnung.Modul, Galnelio.Artikel.PVModul).Modulrahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
@@ -163,7 +163,7 @@ Partial Class UserGestellsystemRALLATIX
 
     Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
 
-        Dim p_AktuelleDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuelleDachzeichnung
+        Dim p_AktuelleDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach
 
         ' Only these three system types relabel controls. Any other type keeps the current labels,
         ' but refreshGestellsystem still runs.
@@ -217,7 +217,7 @@ Partial Class UserGestellsystemRALLATIX
     Private Sub comboDacheindeckung_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
 
         ' Ändert sich mit Dachdeckung, Eindeckung. Es sollte eine Rückkopplung jeweils geben.
-        Me.setDruckAuflastToActiveDrawing(ModPVscout.getAktuelleDachzeichnung.getAufstandsgewicht_pro_m2)
+        Me.setDruckAuflastToActiveDrawing(ModPVscout.getAktuellesDach.getAufstandsgewicht_pro_m2)
 
     End Sub
 

@@ -238,7 +238,7 @@ Partial Public Class UserGestellsystemWelvinex
         End If
     End Sub
 
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
         ' Nicht verfügbar
     End Sub
 

@@ -8,7 +8,7 @@ Namespace LANDANEX.GUI
         Inherits Galnelio.UserControl
         Implements Galnelio.IUserGestellsystemTyp
 
-        Public Overloads Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem
+        Public Overloads Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements Galnelio.IUserGestellsystemTyp.erstelleGestellsystemVonGUI
             Dim gestellsystem As New PVscout.BaseGestellsystem.LANDANEX
             Dim modul As Galnelio.Artikel.PVModul
             Dim dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
@@ -142,7 +142,7 @@ Namespace LANDANEX.GUI
         ''' Shadows hides Control.Parent. This returns only the form assigned here, independent of
         ''' where the control sits in the layout.
         ''' </summary>
-        Public Shadows Property Parent As FrmGestellsystem
+        Public Shadows Property Parent As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
             Get
                 Return m_Parent
             End Get
@@ -158,7 +158,7 @@ Namespace LANDANEX.GUI
 
         End Property
 
-        Public Sub initAnstellwinkel(p_Winkel As Integer)
+        Public Sub initAnstellwinkel(p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
             ' Only 10 and 15 are accepted. Any other value, e.g. 20, returns early and leaves the
             ' list and selection as they were.
             If p_Winkel <> 10 And p_Winkel <> 15 Then

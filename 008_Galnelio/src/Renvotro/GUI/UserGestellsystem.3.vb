@@ -53,10 +53,10 @@ Namespace Renvotro.GUI
             ' False. Tilt angle, layer count and the raised-rack fields below are still read from
             ' the form.
             If p_DatenVonOberflaecheUbernehmen Then
-                If CmbGestellsystem.SelectedIndex <> -1 Then
+                If comboGestellsystemTyp.SelectedIndex <> -1 Then
                     ' SelectedIndex is zero-based and GestellsystemNr one-based, so index 0
                     ' becomes 1.
-                    housing.my_GestellsystemNr = CmbGestellsystem.SelectedIndex + 1
+                    housing.my_GestellsystemNr = comboGestellsystemTyp.SelectedIndex + 1
                 End If
 
                 ' The layer count is copied only while its field is visible. Otherwise
@@ -65,12 +65,12 @@ Namespace Renvotro.GUI
                     housing.my_PV1Lage_Daecher_n = CInt(Me.Parent.numPV1LageDaecher.Value)
                 End If
 
-                If CmbArtikel_Haken.SelectedIndex <> -1 Then
-                    haken = CType(CmbArtikel_Haken.SelectedItem, Renvotro.Artikel.Haken)
+                If comboDachhaken.SelectedIndex <> -1 Then
+                    haken = CType(comboDachhaken.SelectedItem, Renvotro.Artikel.Haken)
                 End If
 
-                If CmbArtikel_Klemme.SelectedIndex <> -1 Then
-                    klemmenartikel = CType(CmbArtikel_Klemme.SelectedItem, Renvotro.Artikel.Klemme)
+                If comboKlemme.SelectedIndex <> -1 Then
+                    klemmenartikel = CType(comboKlemme.SelectedItem, Renvotro.Artikel.Klemme)
                 End If
 
                 If CmbSchienentyp.SelectedIndex <> -1 Then
@@ -92,8 +92,8 @@ Namespace Renvotro.GUI
                 If Galnelio.Konverter.getEindeckungAlsEnum(dataDachzeichnung) = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
                     ' Only an actual Schraube is taken, and only on trapezoidal sheet roofs. Any
                     ' other roof covering passes Nothing as the screw.
-                    If CmbArtikel_Stockschraube.SelectedIndex <> -1 AndAlso TypeOf CmbArtikel_Stockschraube.SelectedItem Is Renvotro.Artikel.Schraube Then
-                        schraubenartikel = CType(CmbArtikel_Stockschraube.SelectedItem, Renvotro.Artikel.Schraube)
+                    If comboHolzschraube.SelectedIndex <> -1 AndAlso TypeOf comboHolzschraube.SelectedItem Is Renvotro.Artikel.Schraube Then
+                        schraubenartikel = CType(comboHolzschraube.SelectedItem, Renvotro.Artikel.Schraube)
                     End If
                 End If
             End If
@@ -114,21 +114,21 @@ Namespace Renvotro.GUI
 
             '-----------------------------------------------------------------------
             'Gestellsystem physikalisch erstellen und Werte übergeben
-            If CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG) Then
+            If CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG) Then
                 ' Roof-parallel types pass fixed values equal to the defaults declared above.
                 ' Spacing, ballast and edge fields on the form have no effect for them.
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.EINLAGIG, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_ZWEILAGIG) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_ZWEILAGIG) Then
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.ZWEILAGIG, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS) Then
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.ZWEILAGIG_CHRONOS, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS) Then
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.EINLAGIG_CHRONOS, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ) Then
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.EINLAGIG_TRAPEZ, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS) Then
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.EINLAGIG_TRAPEZ_CHRONOS, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_SUED) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_SUED) Then
                 'Aufständerung Süd
                 durchFM_EinfluesseBerechnen = chbx_durchFM_EinflüsseBerechnen.Checked
                 abstandLuftdurchlass_mm = tbAbstandLuftdurchlass_mm.getValueAsDouble(0)
@@ -148,7 +148,7 @@ Namespace Renvotro.GUI
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.AUFSTAENDERUNG_SUED, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, durchFM_EinfluesseBerechnen, abstandLuftdurchlass_mm, abstandReihe_m, module_hoehe_m, beiwert, False, False, 1.0, ballast_kg_pro_modul, ballastRand_kg_pro_modul, ballastKeinKies, randabstandNord_m, randabstandSued_m, stutzenAufstaenderungOst_m, stutzenAufstaenderungWest_m, stutzenAufstaenderungNord_m, stutzenAufstaenderungSued_m)
                 ' Only the south branch writes the tilt angle again after initialisiere.
                 housing.my_Anstellwinkel = anstellwinkel
-            ElseIf CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_OSTWEST) Then
+            ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_OSTWEST) Then
                 'Aufständerung Ost-West
                 durchFM_EinfluesseBerechnen = chbx_durchFM_EinflüsseBerechnen.Checked
                 abstandLuftdurchlass_mm = tbAbstandLuftdurchlass_mm.getValueAsDouble(0)
@@ -177,7 +177,7 @@ Namespace Renvotro.GUI
         ''' Shadows hides Control.Parent. This returns the owning settings form as assigned by the
         ''' caller, not the container control, and is Nothing until set.
         ''' </summary>
-        Public Shadows Property Parent As FrmGestellsystem
+        Public Shadows Property Parent As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
             Get
                 Return m_Parent
             End Get
@@ -199,7 +199,7 @@ Namespace Renvotro.GUI
         ''' Only 10, 15 and 20 rebuild the list. Any other value leaves the choices and selection
         ''' unchanged.
         ''' </summary>
-        Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+        Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
             If p_Winkel = 10 OrElse p_Winkel = 15 OrElse p_Winkel = 20 Then
                 ' Clearing first keeps repeated calls from adding duplicate angles.
                 CmbAnstellwinkel.Items.Clear()
@@ -207,7 +207,7 @@ Namespace Renvotro.GUI
                 CmbAnstellwinkel.Items.Add(15)
                 ' 20 degrees is offered only for east-west racks. Asking for 20 with another type
                 ' selects a value not in the list.
-                If CType(CmbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_OSTWEST) Then
+                If CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_OSTWEST) Then
                     CmbAnstellwinkel.Items.Add(20)
                 End If
                 ' The items are boxed Integers, so the selection matches by value, and CInt in

@@ -34,12 +34,12 @@ Partial Public Class UserGestellsystem
             For Each l_Eindeckung As Dacheindeckung In l_Haken.GeeigneteDacheindeckungstypen
                 If l_Dacheindeckung.Equals(l_Eindeckung) Then
                     'Chronos 
-                    If p_IstChronos AndAlso l_Haken.System = Haken.EnumSystem.Chronos Then
+                    If p_IstChronos AndAlso l_Haken.System = Renvotro.Artikel.Artikel.EnumSystem.Chronos Then
                         istGueltig = True
                         Exit For
                     End If
                     'Standard offen
-                    If ((Not p_IstChronos AndAlso l_Haken.System = Haken.EnumSystem.Unbekannt) OrElse (p_IstChronos AndAlso l_Haken.System = Haken.EnumSystem.Unbekannt)) Then
+                    If ((Not p_IstChronos AndAlso l_Haken.System = Renvotro.Artikel.Artikel.EnumSystem.Unbekannt) OrElse (p_IstChronos AndAlso l_Haken.System = Renvotro.Artikel.Artikel.EnumSystem.Unbekannt)) Then
                         istGueltig = True
                         Exit For
                     End If
@@ -69,10 +69,10 @@ Partial Public Class UserGestellsystem
 
     Private Sub initGestellsystemTyp(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Dacheindeckung)
 
-        Me.cmboGestellsystemTyp.Items.Clear()
+        Me.comboGestellsystemTyp.Items.Clear()
 
         For Each l_Gestellsystemtyp As Gestellsystemtyp In GestellsystemManager.getMoeglicheTypen(Hersteller.Renvotro, p_Dachart, p_Eindeckung)
-            Me.cmboGestellsystemTyp.Items.Add(l_Gestellsystemtyp)
+            Me.comboGestellsystemTyp.Items.Add(l_Gestellsystemtyp)
         Next
 
     End Sub
@@ -82,34 +82,34 @@ Partial Public Class UserGestellsystem
     ''' </summary>
     Private Sub initDachhaken(ByVal p_Dacheindeckung As Dacheindeckung, p_IstChronos As Boolean)
 
-        Me.cmboDachhaken.Items.Clear()
+        Me.comboDachhaken.Items.Clear()
 
         ' Suche alle Haken, die für die Dacheindeckung geeignet sind
         For Each l_Haken As Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung, p_IstChronos)
-            Me.cmboDachhaken.Items.Add(l_Haken)
+            Me.comboDachhaken.Items.Add(l_Haken)
         Next
 
         ' The first hook is preselected; an empty list leaves nothing selected.
-        If Me.cmboDachhaken.Items.Count > 0 Then
-            Me.cmboDachhaken.SelectedIndex = 0
+        If Me.comboDachhaken.Items.Count > 0 Then
+            Me.comboDachhaken.SelectedIndex = 0
         End If
 
     End Sub
 
     Private Sub initKlemme()
 
-        Me.cmboKlemme.Items.Clear()
+        Me.comboKlemme.Items.Clear()
 
         ' Suche alle Spannklemmen
         For Each l_Klemme As Klemme In Klemme.getKlemmen()
             ' Spannklemme hinzufügen
-            Me.cmboKlemme.Items.Add(l_Klemme)
+            Me.comboKlemme.Items.Add(l_Klemme)
         Next
 
         ' Index 1 is preselected only when there are at least two clamps. With exactly one clamp,
         ' nothing is selected.
-        If Me.cmboKlemme.Items.Count > 1 Then
-            Me.cmboKlemme.SelectedIndex = 1
+        If Me.comboKlemme.Items.Count > 1 Then
+            Me.comboKlemme.SelectedIndex = 1
         End If
 
     End Sub
@@ -126,11 +126,11 @@ Partial Public Class UserGestellsystem
 
         ' The single-layer system fills only the first rail list from the roof covering and hides
         ' the second layer.
-        If CType(Me.cmboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG Then
+        If CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG Then
             Me.lblSchieneZweiteLage.Visible = False
             Me.cmboSchieneZweiteLage.Visible = False
 
-            For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuelleDachzeichnung().Dacheindeckung, Dacheindeckung))
+            For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuellesDach().Dacheindeckung, Dacheindeckung))
                 Me.cmboSchiene.Items.Add(l_Schiene)
             Next
 
@@ -140,7 +140,7 @@ Partial Public Class UserGestellsystem
                 End If
             End If
 
-        ElseIf CType(Me.cmboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_ZWEILAGIG Then
+        ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_ZWEILAGIG Then
             ' In the two-layer system the first layer holds only a text entry from getText. The
             ' real rail types for the covering go into the second layer.
             Me.cmboSchiene.Items.Add(getText(""))
@@ -151,7 +151,7 @@ Partial Public Class UserGestellsystem
                 End If
             End If
 
-            For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuelleDachzeichnung().Dacheindeckung, Dacheindeckung))
+            For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuellesDach().Dacheindeckung, Dacheindeckung))
                 Me.cmboSchieneZweiteLage.Items.Add(l_Schiene)
             Next
 
@@ -162,10 +162,10 @@ Partial Public Class UserGestellsystem
                 End If
             End If
 
-        ElseIf CType(Me.cmboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS OrElse CType(Me.cmboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS Then
+        ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS OrElse CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS Then
             ' Both Chronos variants get only getText entries in both lists. The single-layer
             ' variant also hides the second layer.
-            If CType(Me.cmboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS Then
+            If CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS Then
                 Me.lblSchieneZweiteLage.Visible = False
                 Me.cmboSchieneZweiteLage.Visible = False
             End If
@@ -190,7 +190,7 @@ Partial Public Class UserGestellsystem
 
     Private Sub initSchrauben(ByVal p_IstChronos As Boolean)
 
-        Me.cmboSchraube.Items.Clear()
+        Me.comboHolzschraube.Items.Clear()
 
         For Each l_Schraube As Schraube In ModDatenbank.GetDatabaseSchrauben()
             If l_Schraube IsNot Nothing AndAlso l_Schraube.ArtikelIstVerfuegbar Then
@@ -199,18 +199,18 @@ Partial Public Class UserGestellsystem
                 If l_Schraube.SchraubenTyp = Schraube.EnumSchraubenTyp.HolzSchraube OrElse l_Schraube.SchraubenTyp = Schraube.EnumSchraubenTyp.Stockschraube Then
                     If p_IstChronos Then
                         If l_Schraube.System = Renvotro.Artikel.Artikel.EnumSystem.Chronos OrElse l_Schraube.System = Renvotro.Artikel.Artikel.EnumSystem.StandardUndChronos Then
-                            Me.cmboSchraube.Items.Add(l_Schraube)
+                            Me.comboHolzschraube.Items.Add(l_Schraube)
                         End If
                     Else
-                        Me.cmboSchraube.Items.Add(l_Schraube)
+                        Me.comboHolzschraube.Items.Add(l_Schraube)
                     End If
                 End If
             End If
         Next
 
-        If Me.cmboSchraube.Items.Count > 0 Then
-            If Me.cmboSchraube.SelectedIndex = -1 Then
-                Me.cmboSchraube.SelectedIndex = 0
+        If Me.comboHolzschraube.Items.Count > 0 Then
+            If Me.comboHolzschraube.SelectedIndex = -1 Then
+                Me.comboHolzschraube.SelectedIndex = 0
             End If
         End If
 
@@ -221,7 +221,7 @@ Partial Public Class UserGestellsystem
     ''' otherwise it gives the quotient below.
     ''' </summary>
     Private Function getSpannweiteSchienenTyp(ByVal p_schienenTyp As Lanvotra.Typ.Schienentyp)
-        Dim msTag As DatenDachzeichnung = CType(getAktuelleDachzeichnung(), DatenDachzeichnung)
+        Dim msTag As DatenDachzeichnung = CType(getAktuellesDach(), DatenDachzeichnung)
         If p_schienenTyp Is Nothing Then Return 0
         If p_schienenTyp.Profil Is Nothing Then Return 0
         ' Item1 is read as the snow load and Item2 as the wind load.

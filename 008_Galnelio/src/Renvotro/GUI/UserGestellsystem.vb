@@ -12,39 +12,39 @@ Partial Class UserGestellsystem
         ' The single-layer, two-layer and trapez branches apply only on non-flat roofs. On a flat
         ' roof those variants fall through to Sued, OstWest or the first entry.
         If gestell.IstEinlagig AndAlso Not istFlachdach AndAlso Not gestell.IstChronos Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG
 
         ElseIf gestell.IstZweilagig AndAlso Not istFlachdach AndAlso Not gestell.IstChronos Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG
 
         ElseIf gestell.IstZweilagig AndAlso Not istFlachdach AndAlso gestell.IstChronos Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG_CHRONOS
 
         ElseIf gestell.IstEinlagig AndAlso Not istFlachdach AndAlso gestell.IstChronos Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS
 
-        ElseIf gestell.IstEinlagigTrapez AndAlso Not istFlachdach Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ
+        ElseIf gestell.istTrapez AndAlso Not istFlachdach Then
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ
 
-        ElseIf gestell.IstEinlagigTrapezChronos AndAlso Not istFlachdach Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS
+        ElseIf gestell.istTrapezChronos AndAlso Not istFlachdach Then
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS
 
-        ElseIf gestell.IstSued Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_SUED
+        ElseIf gestell.istAufstaenderung Then
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_SUED
             Me.rdoAufstaenderung.Checked = True
             Me.setNeigung(gestell.Neigung)
             Me.rdoSued.Checked = True
             Me.rdoSued.Focus()
 
-        ElseIf gestell.IstOstWest Then
-            Me.cboGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
+        ElseIf gestell.istAufstaenderungOstWest Then
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
             Me.rdoOstWest.Checked = True
             Me.rdoOstWest.Focus()
 
         Else
             ' Fallback for any variant not matched above. It needs the list to hold at least one
             ' entry.
-            Me.cboGestellsystem.SelectedIndex = 0
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
 
     End Sub

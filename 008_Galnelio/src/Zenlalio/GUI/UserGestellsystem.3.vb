@@ -38,7 +38,7 @@ Partial Public Class UserGestellsystem
         ' The current drawing must be a DatenDachzeichnung, or this cast throws. Its height, roof
         ' type, pitch and the trapezoid material and overhang all come from it, and it is not
         ' checked for Nothing.
-        Dim altGestellsystem As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuelleDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim altGestellsystem As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim AufstaenderungHoehe As Integer = ModPVscout.getStandardAufstaenderungHoehe()
         Dim VerschatWinkel As Double = 10
         Dim EinlagigWindRichtung As Double = 2
@@ -71,7 +71,7 @@ Partial Public Class UserGestellsystem
             PVModul = Me.Parent.PVModul
         Else
             Projekt = ModPVscout.g_projekt
-            PVModul = TryCast(ModPVscout.getAktuelleDachzeichnung().PVModul, Galnelio.Artikel.PVModul)
+            PVModul = TryCast(ModPVscout.getAktuellesDach().PVModul, Galnelio.Artikel.PVModul)
         End If
 
         ' Item1 is the snow load and Item2 is the wind load. Swapping them would pass the loads

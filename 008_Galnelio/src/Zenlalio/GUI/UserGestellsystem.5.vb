@@ -86,7 +86,7 @@ Partial Class UserGestellsystem
 
     End Sub
 
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
 
 
     End Sub

@@ -171,7 +171,7 @@ Namespace elmenia.GUI
 
         End Sub
 
-        Public Sub initAnstellwinkel(p_Winkel As Integer)
+        Public Sub initAnstellwinkel(p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
 
         End Sub
 
