@@ -29,7 +29,7 @@ Partial Class UserGestellsystemCalnovia
                     CalnoviaGestell = New PVscout.BaseGestellsystem.Calnovia(CType(Galnelio.Artikel.PVModul.StandardModul, Galnelio.Artikel.PVModul))
                 End If
 
-                CalnoviaGestell.SonnenEinfallswinkel = p_SonnenEinfallwinkelGrad
+                CalnoviaGestell.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
             End If
             Me.GestellsystemtypenLaden()
 

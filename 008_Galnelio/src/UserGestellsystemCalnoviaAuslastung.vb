@@ -29,7 +29,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         If Gestellsystem Is Nothing Then
             ' Neues Gestellsystem mit dem Modul des Formulars anlegen
             Gestellsystem = New PVscout.BaseGestellsystem.Calnovia(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul)
-            Gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            Gestellsystem.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         ' The type list is filled first, because assigning SelectedItem only takes effect for an
@@ -234,7 +234,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         '### Neigungswinkel setzen ###
-        If Gestellsystem.Neigungswinkel < 1 Or Gestellsystem.Neigungswinkel > 90 Then
+        If Gestellsystem.SonnenEinfallwinkel_grad < 1 Or Gestellsystem.SonnenEinfallwinkel_grad > 90 Then
             Try
                 ' A tilt outside 1 to 90 counts as unset. The project's tilt is used only if it is
                 ' above 1, so a tilt of exactly 1 falls back to the preset.
@@ -249,7 +249,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         Else
             ' NumericUpDown.Value throws ArgumentOutOfRangeException for a value outside its
             ' Minimum and Maximum.
-            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Gestellsystem.Neigungswinkel)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Gestellsystem.SonnenEinfallwinkel_grad)
         End If
 
         ' SingleFix always disables the screw. For other types the checkbox changes only when an

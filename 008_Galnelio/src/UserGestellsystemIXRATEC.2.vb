@@ -63,7 +63,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             If m_Parent.tb_Anstellwinkel.Enabled Then
                 ' Read only while the field is enabled. CInt throws on text that is not a number.
-                p_Gestellsystem.Anstellwinkel = CInt(m_Parent.tb_Anstellwinkel.Text)
+                p_Gestellsystem.Anstellwinkel_grad = CInt(m_Parent.tb_Anstellwinkel.Text)
             End If
 
             If Me.lb_BodenSparrenhalter.SelectedIndex <> -1 Then

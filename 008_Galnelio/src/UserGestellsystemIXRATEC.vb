@@ -14,7 +14,7 @@ Partial Public Class UserGestellsystemIXRATEC
         ' sun angle. All later lookups then fall back to the first list entries.
         If gestellsystem Is Nothing Then
             gestellsystem = New PVscout.BaseGestellsystem.IXRATEC()
-            gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            gestellsystem.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         Dim flachdach As Boolean = False
@@ -133,7 +133,7 @@ Partial Public Class UserGestellsystemIXRATEC
             ' An angle outside 1 to 90 counts as unset. It then falls back to the current
             ' drawing's rack angle, taken over only when above 1, and otherwise to
             ' StandardNeigungswinkel.
-            If gestellsystem.Winkel < 1 Or gestellsystem.Winkel > 90 Then
+            If gestellsystem.SonnenEinfallwinkel_grad < 1 Or gestellsystem.SonnenEinfallwinkel_grad > 90 Then
                 Try
                     If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
                         If getAktuellesDach().Gestellsystem.Winkel > 1 Then
@@ -148,7 +148,7 @@ Partial Public Class UserGestellsystemIXRATEC
                     CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
                 End Try
             Else
-                CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = gestellsystem.Winkel
+                CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = gestellsystem.SonnenEinfallwinkel_grad
             End If
         End With
     End Sub

@@ -25,7 +25,7 @@ Partial Public Class UserGestellsystemLanvotra
         ' kein Gestellsystem übergeben -> neues anlegen
         If g Is Nothing Then
             g = New PVscout.BaseGestellsystem.Lanvotra()
-            g.Neigung = p_SonnenEinfallwinkelGrad
+            g.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         ' Dachart checken ...
@@ -173,7 +173,7 @@ Partial Public Class UserGestellsystemLanvotra
         End If
 
         ' Neigung
-        If g.Neigung < 1 Or g.Neigung > 90 Then
+        If g.SonnenEinfallwinkel_grad < 1 Or g.SonnenEinfallwinkel_grad > 90 Then
 
             Try
 
@@ -192,7 +192,7 @@ Partial Public Class UserGestellsystemLanvotra
             End Try
 
         Else
-            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(g.Neigung)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(g.SonnenEinfallwinkel_grad)
         End If
 
     End Sub

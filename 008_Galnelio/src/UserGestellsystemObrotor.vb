@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemObrotor
         ' default.
         If gestell Is Nothing Then
             gestell = New PVscout.BaseGestellsystem.Obrotor
-            gestell.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            gestell.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         bFlachdach = False
@@ -144,7 +144,7 @@ Partial Public Class UserGestellsystemObrotor
 
         ' Valid tilt is 1 to 90. Outside that range, the current drawing's tilt is used if it is
         ' above 1, otherwise the standard tilt. On any exception the field shows "unbekannt".
-        If gestell.Neigungswinkel < 1 Or gestell.Neigungswinkel > 90 Then
+        If gestell.SonnenEinfallwinkel_grad < 1 Or gestell.SonnenEinfallwinkel_grad > 90 Then
 
             Try
 
@@ -159,7 +159,7 @@ Partial Public Class UserGestellsystemObrotor
             End Try
 
         Else
-            Me.Elternform.napNeigungswinkel.Value = gestell.Neigungswinkel
+            Me.Elternform.napNeigungswinkel.Value = gestell.SonnenEinfallwinkel_grad
         End If
 
         If ModPVscout.ExpertenModus Then

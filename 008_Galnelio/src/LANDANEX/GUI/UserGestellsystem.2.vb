@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystem
         ' angle, so the selections below fall back to their defaults.
         If gS Is Nothing Then
             gS = New PVscout.BaseGestellsystem.LANDANEX()
-            gS.AutoWinkel = p_SonnenEinfallwinkelGrad
+            gS.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         istFlachdach = False
@@ -142,7 +142,7 @@ Partial Public Class UserGestellsystem
 
         ' Only angles from 1 to 90 degrees are taken as they are. For example, 0 or 95 falls back
         ' to the current system's angle when that is above 1, otherwise to the standard angle.
-        If gS.AutoWinkel < 1 Or gS.AutoWinkel > 90 Then
+        If gS.SonnenEinfallwinkel_grad < 1 Or gS.SonnenEinfallwinkel_grad > 90 Then
             Try
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem.AutoWinkel > 1 Then
                     DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
@@ -153,7 +153,7 @@ Partial Public Class UserGestellsystem
                 DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
         Else
-            DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(gS.AutoWinkel)
+            DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(gS.SonnenEinfallwinkel_grad)
         End If
 
         ' Runs last so that it overrides the visibility set by the type branches. Hooks are also

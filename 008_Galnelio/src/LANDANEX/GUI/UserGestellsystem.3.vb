@@ -119,12 +119,12 @@ Namespace LANDANEX.GUI
                                          schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach(dachzeichnung.Dachart))
                     ' The angle is assigned after configuring, so it overrides whatever
                     ' konfiguriereGestellsystem set.
-                    gestellsystem.Anstellwinkel = winkel
+                    gestellsystem.Anstellwinkel_grad = winkel
 
                 Case DirectCast(Me.GestellsystemTypComboBox.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_OSTWEST
                     konfiguriereGestellsystem(gestellsystem, LANDANEX.Typ.Gestellsystem.AUFSTAENDERUNG_OSTWEST, modul,
                                       windlast, schneelast, dachhoehe, dachzeichnung.Dachneigung, dachhaken, grundtraeger, verbinder, schlitzvorgabe, kabelverlegetyp, winkel, laengeSchraube, klemme, False, False, dachzeichnung.istFlachdach(dachzeichnung.Dachart))
-                    gestellsystem.Anstellwinkel = winkel
+                    gestellsystem.Anstellwinkel_grad = winkel
 
                 Case Else
                     ' The fallback builds a single-layer insert system with both module options

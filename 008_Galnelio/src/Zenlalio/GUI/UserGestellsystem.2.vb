@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystem
         ' Kein Gestellsystem übergeben: mit Standardwerten arbeiten
         If gestellsystem Is Nothing Then
             gestellsystem = New PVscout.BaseGestellsystem.Zenlalio()
-            gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            gestellsystem.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         istFlachdach = False
@@ -275,7 +275,7 @@ Partial Public Class UserGestellsystem
         End If
 
         ' Neigung übernehmen
-        If gestellsystem.Neigung < 1 Or gestellsystem.Neigung > 90 Then
+        If gestellsystem.SonnenEinfallwinkel_grad < 1 Or gestellsystem.SonnenEinfallwinkel_grad > 90 Then
             ' Setting NumericUpDown.Value outside its Minimum and Maximum throws, so both fallback
             ' assignments run inside this Try.
             Try
@@ -292,7 +292,7 @@ Partial Public Class UserGestellsystem
                 CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
         Else
-            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(gestellsystem.Neigung)
+            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(gestellsystem.SonnenEinfallwinkel_grad)
         End If
 
     End Sub

@@ -35,7 +35,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' default object rather than failing.
         If myElmenia Is Nothing Then
             myElmenia = New PVscout.BaseGestellsystem.elmenia()
-            myElmenia.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            myElmenia.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         Me.WerteGeaendert = False
@@ -173,7 +173,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' Tilt is valid from 1 to 90 inclusive. Otherwise the project tilt is used only if it is
         ' above 1, else the default setting. Any exception, such as a value outside the nudNeigung
         ' range, gives 30.
-        If myElmenia.Neigung < 1 Or myElmenia.Neigung > 90 Then
+        If myElmenia.SonnenEinfallwinkel_grad < 1 Or myElmenia.SonnenEinfallwinkel_grad > 90 Then
             Try
                 If ProjektVerwaltung.AktuellesProjekt IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung > 1 Then
                     CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
@@ -184,7 +184,7 @@ Partial Public Class UserGestellsystemAuslastung
                 CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("30")
             End Try
         Else
-            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(myElmenia.Neigung)
+            CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(myElmenia.SonnenEinfallwinkel_grad)
         End If
 
         If Me.cbHaken.Enabled Then
