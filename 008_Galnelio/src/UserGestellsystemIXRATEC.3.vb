@@ -52,17 +52,17 @@ Partial Public Class UserGestellsystemIXRATEC
             ' Case expressions are tested left to right and stop at the first match, so the
             ' Nothing check must stay first, before getPVModulrahmen is called on the module. A
             ' missing or unknown frame offers every clamp system.
-            Case p_PVModul Is Nothing, Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.getPVModulrahmen, p_PVModul.getPVModulrahmen Is Nothing
+            Case p_PVModul Is Nothing, Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen, p_PVModul.ModulRahmen Is Nothing
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
                 For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsysteme
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
-            Case Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.getPVModulrahmen
+            Case Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
                 For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmen
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
-            Case p_PVModul.getPVModulrahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS, p_PVModul.getPVModulrahmen.ToString = ""
+            Case p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS, p_PVModul.ModulRahmen.ToString = ""
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
                 For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmenlos
                     comboModulKlemmen.Items.Add(klemmtyp)

@@ -200,19 +200,19 @@ Partial Public Class UserGestellsystemRALLATIX
         ' A missing module, or an unknown or unset frame, gets every clamp system. Both this
         ' branch and the framed branch return before the restore below, so those lists start with
         ' no selection.
-        If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.EigenschaftModulRahmenProfil OrElse p_PVModul.EigenschaftModulRahmenProfil = Nothing Then
+        If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen OrElse p_PVModul.ModulRahmen = Nothing Then
             ' ohne Rahmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getAlle()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
-        ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.EigenschaftModulRahmenProfil Then
+        ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen Then
             ' mit Rahmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmen()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
-        ElseIf p_PVModul.EigenschaftModulRahmenProfil = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.EigenschaftModulRahmenProfil.ToString() = "" Then
+        ElseIf p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.ModulRahmen.ToString() = "" Then
             ' rahmenlos
             'modulspezifische Auswahl von Zubehör, hier rahmenlose Klemmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmenlos()
