@@ -58,4 +58,9 @@ Partial Class UserGestellsystemCalnovia
             Return Me.ParentForm
         End Get
     End Property
+    Friend WithEvents klb_Dachhaken As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents klb_G2FSchraubschelle As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents klb_GestellSystem As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents klb_Montagezeit As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents klb_Schienenlaenge As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

@@ -107,4 +107,6 @@ Partial Class UserGestellsystemCalnoviaAuslastung
             End If
         Next
     End Sub
+    Friend WithEvents pbBefestigungsmittel As New Galnelio.Controls.PictureBox
+    Friend WithEvents pbBefestigungsmittelGross As New Galnelio.Controls.PictureBox
 End Class

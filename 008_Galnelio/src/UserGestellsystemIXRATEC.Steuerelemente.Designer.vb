@@ -41,4 +41,6 @@ Partial Class UserGestellsystemIXRATEC
     Friend WithEvents TextBox_Hakenanzahl As New Galnelio.Controls.TextBox
     Friend WithEvents TextBox_Sparrenabstand As New Galnelio.Controls.TextBox
     Friend WithEvents txtAuswahlKlemmeGeklemmt As New Galnelio.Controls.TextBox
+    Friend WithEvents ugbAufstaenderung As New Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents ugbReduzierung As New Galnelio.Controls.GroupBoxLanguage
 End Class

@@ -17,4 +17,5 @@ Partial Class UserGestellsystemLanvotra
     Friend WithEvents comboSchienentypAuflast As New Galnelio.Controls.ComboBox
     Friend WithEvents dd_gestellTyp As New Galnelio.Controls.ComboBox
     Friend WithEvents lblHaken As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents CheckBoxHorizontalschnitt As New Galnelio.Controls.CheckBoxLanguage
 End Class

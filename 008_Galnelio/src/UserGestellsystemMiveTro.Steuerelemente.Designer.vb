@@ -12,4 +12,5 @@ Partial Class UserGestellsystemMiveTro
     Friend WithEvents chkSonderbefestigung As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents gbAufstaenderung As New Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents nudAnstellwinkel As New Galnelio.Controls.NumericUpDownDecimal
+    Friend WithEvents txtAufstaenderung As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

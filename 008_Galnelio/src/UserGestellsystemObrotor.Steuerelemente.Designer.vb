@@ -67,4 +67,17 @@ Partial Class UserGestellsystemObrotor
             Return Me.ParentForm
         End Get
     End Property
+    Friend WithEvents CheckBoxAlleModultypenverwenden As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckBoxExtraPVModule As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckboxLeicht As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents CheckboxReihenjePVModul As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents TabpageBallastgewichte1 As New Galnelio.Controls.Panel With {.Name = "TabpageBallastgewichte1"}
+    Friend WithEvents TabpageGestellsystem As New Galnelio.Controls.Panel With {.Name = "TabpageGestellsystem"}
+    Friend WithEvents TabpageKabelzubehoer As New Galnelio.Controls.Panel With {.Name = "TabpageKabelzubehoer"}
+    Friend WithEvents TabpageSaegezahnschienen As New Galnelio.Controls.Panel With {.Name = "TabpageSaegezahnschienen"}
+    Friend WithEvents TabpageSchutzkissen As New Galnelio.Controls.Panel With {.Name = "TabpageSchutzkissen"}
+    Friend WithEvents tSchienenabstand As New Galnelio.Controls.TextBox
+    Friend WithEvents tSchienenlaenge As New Galnelio.Controls.TextBox
+    Friend WithEvents tStuetzenabstand As New Galnelio.Controls.TextBox
+    Friend WithEvents tStuetzenhoehe As New Galnelio.Controls.TextBox
 End Class

@@ -392,7 +392,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
     End Sub
 
-    Public ReadOnly Property TraegerProfilArtMt As RALLATIX.Typ.Schienentyp Implements Galnelio.IUserGestellsystemTyp.TraegerProfilArtMt
+    Public ReadOnly Property TraegerProfilArtMt As RALLATIX.Typ.Schienentyp
 
         Get
 
@@ -405,7 +405,7 @@ Partial Public Class UserGestellsystemRALLATIX
         End Get
 
     End Property
-    Public ReadOnly Property TraegerProfilArtGt As RALLATIX.Typ.Schienentyp Implements Galnelio.IUserGestellsystemTyp.TraegerProfilArtGt
+    Public ReadOnly Property TraegerProfilArtGt As RALLATIX.Typ.Schienentyp
 
         Get
 

@@ -81,5 +81,8 @@ Partial Class UserGestellsystem
     Friend WithEvents tbValue7 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbValue8 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbValue9 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents chbx_BallastKeinKies As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chbx_durchFM_EinflüsseBerechnen As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chbx_K_Gestell As New Galnelio.Controls.CheckBoxLanguage
 End Class
 End Namespace

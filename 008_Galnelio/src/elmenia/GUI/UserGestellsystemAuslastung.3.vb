@@ -193,7 +193,7 @@ Partial Public Class UserGestellsystemAuslastung
     ''' The first checked item wins, and the result is Nothing when no item is checked or its Tag is
     ''' empty.
     ''' </summary>
-    Public ReadOnly Property SchienentypLv As Typ.Schienentyp Implements IUserGestellsystemTyp.SchienentypLv
+    Public ReadOnly Property SchienentypLv As Typ.Schienentyp
         Get
             If Me.lvwSchiene IsNot Nothing AndAlso Me.lvwSchiene.CheckedItems.Count > 0 AndAlso Me.lvwSchiene.CheckedItems(0).Tag IsNot Nothing Then
                 Return CType(Me.lvwSchiene.CheckedItems(0).Tag, Typ.Schienentyp)
@@ -202,7 +202,7 @@ Partial Public Class UserGestellsystemAuslastung
         End Get
     End Property
 
-    Public ReadOnly Property SchienentypGtLv As Typ.Schienentyp Implements IUserGestellsystemTyp.SchienentypGtLv
+    Public ReadOnly Property SchienentypGtLv As Typ.Schienentyp
         Get
             If Me.lvwGt IsNot Nothing AndAlso Me.lvwGt.CheckedItems.Count > 0 AndAlso Me.lvwGt.CheckedItems(0).Tag IsNot Nothing Then
                 Return CType(Me.lvwGt.CheckedItems(0).Tag, Typ.Schienentyp)

@@ -73,5 +73,7 @@ Partial Class UserGestellsystemAuslastung
     Friend WithEvents PictureBox7 As Galnelio.Controls.PictureBox
     Friend WithEvents Registerkarten1 As Galnelio.Controls.Navigation.Registerkarten
     Friend WithEvents txtKlemme As New Galnelio.Controls.TextBox
+    Friend WithEvents cbSchieneOben As New Galnelio.Controls.ComboBox
+    Friend WithEvents cbSchieneUnten As New Galnelio.Controls.ComboBox
 End Class
 End Namespace
