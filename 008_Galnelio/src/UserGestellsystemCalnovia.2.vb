@@ -84,11 +84,11 @@ Partial Public Class UserGestellsystemCalnovia
             End If
 
             If Me.cmbDachbefestigung.Enabled Then
-                l_IGestell.Dachbefestigung = CType(Me.cmbDachbefestigung.Value, Galnelio.Interface.Statik.IDachbefestigung)
+                l_IGestell.Dachhaken = CType(Me.cmbDachbefestigung.Value, Galnelio.Interface.Statik.IDachbefestigung)
             Else
                 ' A disabled roof-fastening combo clears the value rather than leaving the
                 ' constructor default.
-                l_IGestell.Dachbefestigung = Nothing
+                l_IGestell.Dachhaken = Nothing
             End If
 
             If Me.cmbSchienenlaenge.Visible AndAlso Me.cmbSchienenlaenge.Value IsNot Nothing Then
@@ -101,16 +101,16 @@ Partial Public Class UserGestellsystemCalnovia
             l_IGestell.Schienenverbinder = Not Me.chkOhneSchienenverbinder.Checked
 
             If Me.cmbTraegerprofil.SelectedIndex <> -1 Then
-                l_IGestell.Traegerprofil = CType(Me.cmbTraegerprofil.Value, Calnovia.Typ.TraegerProfilArt)
+                l_IGestell.TraegerProfilArt = CType(Me.cmbTraegerprofil.Value, Calnovia.Typ.TraegerProfilArt)
                 ' The same carrier profile value is used for both the carrier and the base
                 ' profile.
-                l_IGestell.Grundprofil = CType(Me.cmbTraegerprofil.Value, Calnovia.Typ.TraegerProfilArt)
+                l_IGestell.TraegerProfilArtGt = CType(Me.cmbTraegerprofil.Value, Calnovia.Typ.TraegerProfilArt)
             End If
 
             If Me.cmbKlemmsystem.SelectedIndex <> -1 Then
                 l_IGestell.Klemmsystem = CType(Me.cmbKlemmsystem.Value, Calnovia.Typ.Klemmsystem)
-                l_IGestell.IstRapid = (l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID OrElse l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW)
-                l_IGestell.IstKralle = (l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.KRALLE)
+                l_IGestell.RapidKlemmeVerwenden = (l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID OrElse l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW)
+                l_IGestell.KralleKlemmeVerwenden = (l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.KRALLE)
                 l_IGestell.MitErdung = (l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG OrElse l_IGestell.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG)
             End If
 
@@ -122,9 +122,9 @@ Partial Public Class UserGestellsystemCalnovia
 
             ' A screw needs both the checkbox and a selection. Otherwise any screw is removed.
             If Me.chkSchraube.Checked AndAlso Me.cmbSchraube.SelectedIndex <> -1 Then
-                l_IGestell.Schraube = CType(Me.cmbSchraube.Value, Calnovia.Artikel.Schraube)
+                l_IGestell.Holzschraube = CType(Me.cmbSchraube.Value, Calnovia.Artikel.Schraube)
             Else
-                l_IGestell.Schraube = Nothing
+                l_IGestell.Holzschraube = Nothing
             End If
 
             If Me.Parent.uneReihenabstand.Enabled Then

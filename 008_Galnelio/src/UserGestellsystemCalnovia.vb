@@ -107,9 +107,9 @@ Partial Class UserGestellsystemCalnovia
             ' Single-layer is tested before two-layer, so a rack with both flags is shown as
             ' single-layer. The Plus constructions are kept out of the plain AluGrid branches, so
             ' a Plus construction is never shown as plain AluGrid or AluGrid 100.
-            If CBool(CalnoviaGestell.IsEinlagig) = True Then
+            If CBool(CalnoviaGestell.istEinlagig) = True Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
-            ElseIf CBool(CalnoviaGestell.IsCalnoviaZweilagig) = True Then
+            ElseIf CBool(CalnoviaGestell.istZweilagig) = True Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG
             ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.SingleFix Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX
@@ -160,7 +160,7 @@ Partial Class UserGestellsystemCalnovia
             End If
 
             ' KlickTop takes priority over the rack's stored hook variant.
-            If CalnoviaGestell.IstKlickTop Then
+            If CalnoviaGestell.KlickTop Then
                 Me.cBox_Hakenvariante.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop
             Else
                 Me.cBox_Hakenvariante.SelectedItem = CalnoviaGestell.Hakenvariante

@@ -29,7 +29,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         If Me.DachbefestigungLv.SelectedItems.Count > 0 Then
-            g.Dachbefestigung = CType(Me.DachbefestigungLv.SelectedItems(0).Tag, Galnelio.[Interface].Statik.IDachbefestigung)
+            g.Dachhaken = CType(Me.DachbefestigungLv.SelectedItems(0).Tag, Galnelio.[Interface].Statik.IDachbefestigung)
         End If
 
         If m_zeigeSchienenLangenAuswahl = True Then
@@ -39,7 +39,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         ' KLICKTOP
-        g.IstKlickTop = (Me.HakenVarianteComboAufdach.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop)
+        g.KlickTop = (Me.HakenVarianteComboAufdach.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop)
 
         ' A ticked "fixed" box means the fastening distance is not optimised.
         g.BefestigungsabstandOptimieren = Not Me.chkBefestigungsabstandFest.Checked
@@ -59,8 +59,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             g.Klemmsystem = CType(Me.AuflastKlemmenCombo.SelectedItem, Calnovia.Typ.Klemmsystem)
 
             ' RAPID
-            g.IstRapid = g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW
-            g.IstKralle = g.Klemmsystem = Calnovia.Typ.Klemmsystem.KRALLE
+            g.RapidKlemmeVerwenden = g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_SW
+            g.KralleKlemmeVerwenden = g.Klemmsystem = Calnovia.Typ.Klemmsystem.KRALLE
 
             If g.Klemmsystem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG OrElse g.Klemmsystem = Calnovia.Typ.Klemmsystem.RAPID_MIT_ERDUNG Then
                 g.EndklammernAusführungMitErdung = True

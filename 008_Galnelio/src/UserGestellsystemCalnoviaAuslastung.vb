@@ -87,7 +87,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         '### Hakenvariante auswählen ###
-        If Gestellsystem.IstKlickTop Then
+        If Gestellsystem.KlickTop Then
             Me.ComboBoxHakenVariante.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop
         Else
             Me.ComboBoxHakenVariante.SelectedItem = Gestellsystem.HakenVariante

@@ -54,13 +54,13 @@ Partial Public Class UserGestellsystemIXRATEC
             ' first.
             .HakenEinlesen(dd.Dacheindeckung)
 
-            If gestellsystem.Haken IsNot Nothing Then
+            If gestellsystem.Dachhaken IsNot Nothing Then
                 If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
                     For i1 = 0 To .cboKlemmsystemBezeichnung.Items.Count - 1
                         ' This list holds hooks, and the type check skips entries of any other
                         ' type before the cast.
                         If TypeOf .cboKlemmsystemBezeichnung.Items(i1) Is IXRATEC.Artikel.Haken Then
-                            If gestellsystem.Haken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
+                            If gestellsystem.Dachhaken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
                                 .cboKlemmsystemBezeichnung.SelectedIndex = i1
                                 Exit For
                             End If
@@ -79,10 +79,10 @@ Partial Public Class UserGestellsystemIXRATEC
 
             .Schienentypen_Einlesen()
 
-            If gestellsystem.Schiene IsNot Nothing Then
+            If gestellsystem.Modultraeger IsNot Nothing Then
                 If .cboSchienentyp.Items.Count > 0 Then
                     For i2 = 0 To .cboSchienentyp.Items.Count - 1
-                        If CType(.cboSchienentyp.Items(i2), IXRATEC.Typ.Schienentyp) = gestellsystem.Schiene Then
+                        If CType(.cboSchienentyp.Items(i2), IXRATEC.Typ.Schienentyp) = gestellsystem.Modultraeger Then
                             .cboSchienentyp.SelectedIndex = i2
                             Exit For
                         End If
@@ -99,10 +99,10 @@ Partial Public Class UserGestellsystemIXRATEC
             ' The clamp systems offered depend on the PV module chosen in the parent form.
             .Klemmsysteme_Einlesen(CType(.ParentForm, FrmGestellsystem).PVModul)
 
-            If gestellsystem.Klemmsystem IsNot Nothing Then
+            If gestellsystem.Modulklemmen IsNot Nothing Then
                 If .cboKlemmsystem.Items.Count > 0 Then
                     For i3 = 0 To .cboKlemmsystem.Items.Count - 1
-                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Klemmsystem Then
+                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Modulklemmen Then
                             .cboKlemmsystem.SelectedIndex = i3
                             Exit For
                         End If

@@ -61,10 +61,10 @@ Partial Public Class UserGestellsystemLanvotra
         Me.SystemAnzeigeAnpassen(daten.Dacheindeckung, istPlan)
 
         ' Haken ...
-        If g.Haken IsNot Nothing Then
+        If g.Dachhaken IsNot Nothing Then
             If Me.cmbHaken.Items.Count > 0 Then
                 For i As Integer = 0 To Me.cmbHaken.Items.Count - 1
-                    If g.Haken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
+                    If g.Dachhaken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
                         Me.cmbHaken.SelectedIndex = i
                         Exit For
                     End If
@@ -116,10 +116,10 @@ Partial Public Class UserGestellsystemLanvotra
         Me.SetPVModul(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul)
 
         ' Klemmen
-        If g.Klemmsystem IsNot Nothing Then
+        If g.Modulklemmen IsNot Nothing Then
             If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
                 For i As Integer = 0 To Me.cmbKlemmenEinlagig.Items.Count - 1
-                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Klemmsystem) Then
+                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Modulklemmen) Then
                         Me.cmbKlemmenEinlagig.SelectedIndex = i
                         Exit For
                     End If

@@ -33,11 +33,11 @@ Partial Public Class UserGestellsystemObrotor
         ' The first matching flag wins; with no flag set, the first list entry is chosen.
         If gestell.IstAufstaenderung Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG
-        ElseIf gestell.IstOstWest Then
+        ElseIf gestell.istAufstaenderungOstWest Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST
         ElseIf gestell.IstTrapezHF Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
-        ElseIf gestell.IstTrapezQF Then
+        ElseIf gestell.istGestellTrapezQF Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF
         Else
             cbxGestellsystem.SelectedIndex = 0

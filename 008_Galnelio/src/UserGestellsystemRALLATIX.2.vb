@@ -61,7 +61,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG
 
-        ElseIf gs.IstEinlegesystem Then
+        ElseIf gs.istEinlege Then
 
             comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE
 
@@ -72,7 +72,7 @@ Partial Public Class UserGestellsystemRALLATIX
         End If
 
 
-        If gs.Dachbefestigung IsNot Nothing Then
+        If gs.Dachhaken IsNot Nothing Then
 
             If comboBoxBefestigungSchraubenlaenge.Items.Count > 0 Then
 
@@ -80,7 +80,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
                     ' The fastener is matched with Equals against each item, and the first match
                     ' wins.
-                    If gs.Dachbefestigung.Equals(CType(comboBoxBefestigungSchraubenlaenge.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
+                    If gs.Dachhaken.Equals(CType(comboBoxBefestigungSchraubenlaenge.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
 
                         comboBoxBefestigungSchraubenlaenge.SelectedIndex = z1
 
@@ -172,13 +172,13 @@ Partial Public Class UserGestellsystemRALLATIX
         ' The clamp list depends on the project's PV module, so it is refilled before matching.
         initKlemmsystem(Parent.PVModul)
 
-        If gs.TypKlemmsystem IsNot Nothing Then
+        If gs.Klemmsystem IsNot Nothing Then
 
             If comboBox_Klempe.Items.Count > 0 Then
 
                 For z4 = 0 To comboBox_Klempe.Items.Count - 1
 
-                    If DirectCast(Me.comboBox_Klempe.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.TypKlemmsystem Then
+                    If DirectCast(Me.comboBox_Klempe.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.Klemmsystem Then
 
                         Me.comboBox_Klempe.SelectedIndex = z4
 
@@ -306,7 +306,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             If comboBox_Klempe.SelectedIndex <> -1 Then
 
-                gs.TypKlemmsystem = DirectCast(comboBox_Klempe.SelectedItem, RALLATIX.Typ.Klemmsystem)
+                gs.Klemmsystem = DirectCast(comboBox_Klempe.SelectedItem, RALLATIX.Typ.Klemmsystem)
 
             End If
 

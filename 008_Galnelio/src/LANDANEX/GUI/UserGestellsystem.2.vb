@@ -54,20 +54,20 @@ Partial Public Class UserGestellsystem
 
         ' On a flat roof none of the first four branches can match, so only south or east-west
         ' mounting or the first type remains.
-        If gS.IstEinlagig AndAlso Not istFlachdach AndAlso Not gS.IstEinlegesystem Then
+        If gS.IstEinlagig AndAlso Not istFlachdach AndAlso Not gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso Not gS.IstEinlegesystem Then
+        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso Not gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG
             cbGrundtraegerKurzeSchiene.Visible = True
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstEinlagig AndAlso Not istFlachdach AndAlso gS.IstEinlegesystem Then
+        ElseIf gS.IstEinlagig AndAlso Not istFlachdach AndAlso gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_EINLAGIG
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso gS.IstEinlegesystem Then
+        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG
             cbGrundtraegerKurzeSchiene.Visible = True
             cbKurzeSchienenVerwenden.Visible = True
@@ -91,9 +91,9 @@ Partial Public Class UserGestellsystem
         ' is chosen.
         HakenLaden(d.GetDacheindeckung(), CType(cmbGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
 
-        If gS.Haken IsNot Nothing AndAlso cmbHaken.Items.Count > 0 Then
+        If gS.Dachhaken IsNot Nothing AndAlso cmbHaken.Items.Count > 0 Then
             For y As Integer = 0 To cmbHaken.Items.Count - 1
-                If gS.Haken.Equals(DirectCast(cmbHaken.Items(y), LANDANEX.Artikel.Haken)) Then
+                If gS.Dachhaken.Equals(DirectCast(cmbHaken.Items(y), LANDANEX.Artikel.Haken)) Then
                     cmbHaken.SelectedIndex = y
                     Exit For
                 End If

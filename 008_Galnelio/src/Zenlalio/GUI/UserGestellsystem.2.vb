@@ -57,19 +57,19 @@ Partial Public Class UserGestellsystem
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG
         ElseIf gestellsystem.IstZweilagig Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
-        ElseIf gestellsystem.IstTrfixEinlagigTrapez Then
+        ElseIf gestellsystem.istTRfixS Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ
-        ElseIf gestellsystem.IstTrfixEinlagigTrapezLang Then
+        ElseIf gestellsystem.istTRfixL Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG
-        ElseIf gestellsystem.IstTricDuoOstWest Then
+        ElseIf gestellsystem.istAufstaenderungOstWestDuo Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST
-        ElseIf gestellsystem.IstTricDuoSued10 Then
+        ElseIf gestellsystem.istAufstaenderungDuo10 Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10
-        ElseIf gestellsystem.IstTricDuoSued18 Then
+        ElseIf gestellsystem.istAufstaenderungDuo18 Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18
-        ElseIf gestellsystem.IstTricFboxOstWest Then
+        ElseIf gestellsystem.istAufstaenderungOstWestBox Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST
-        ElseIf gestellsystem.IstTricFboxSued Then
+        ElseIf gestellsystem.istAufstaenderungBox Then
             Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED
         Else
             Me.ComboBoxGestellsystem.SelectedIndex = 0
@@ -84,10 +84,10 @@ Partial Public Class UserGestellsystem
             Me.LastenAnzeigen(datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort, Nothing)
 
             ' Haken suchen
-            If gestellsystem.Haken IsNot Nothing AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
+            If gestellsystem.Dachhaken IsNot Nothing AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
                 For k As Integer = 0 To Me.ComboBoxHaken.Items.Count - 1
                     ' Items that are not hooks are skipped before the comparison.
-                    If TypeOf Me.ComboBoxHaken.Items(k) Is Zenlalio.Artikel.Haken AndAlso gestellsystem.Haken.Equals(CType(Me.ComboBoxHaken.Items(k), Zenlalio.Artikel.Haken)) Then
+                    If TypeOf Me.ComboBoxHaken.Items(k) Is Zenlalio.Artikel.Haken AndAlso gestellsystem.Dachhaken.Equals(CType(Me.ComboBoxHaken.Items(k), Zenlalio.Artikel.Haken)) Then
                         ' Haken in der ComboBox gefunden
                         Me.ComboBoxHaken.SelectedIndex = k
                         Exit For
@@ -106,9 +106,9 @@ Partial Public Class UserGestellsystem
             Me.SchienenFuellen()
 
             ' Schiene suchen
-            If gestellsystem.Schiene IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
+            If gestellsystem.Modultraeger IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
                 For k As Integer = 0 To Me.ComboBoxSchiene.Items.Count - 1
-                    If CType(Me.ComboBoxSchiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Schiene) Then
+                    If CType(Me.ComboBoxSchiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Modultraeger) Then
                         ' Schiene in der ComboBox gefunden
                         Me.ComboBoxSchiene.SelectedIndex = k
                         Exit For
@@ -121,9 +121,9 @@ Partial Public Class UserGestellsystem
             End If
 
             ' Querschiene suchen
-            If gestellsystem.Querschiene IsNot Nothing AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
+            If gestellsystem.Grundtraeger IsNot Nothing AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
                 For k As Integer = 0 To Me.ComboBoxQuerschiene.Items.Count - 1
-                    If CType(Me.ComboBoxQuerschiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Querschiene) Then
+                    If CType(Me.ComboBoxQuerschiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Grundtraeger) Then
                         ' Querschiene in der ComboBox gefunden
                         Me.ComboBoxQuerschiene.SelectedIndex = k
                         Exit For
@@ -137,12 +137,12 @@ Partial Public Class UserGestellsystem
 
             ' The clamp lists are built from the rail stored in the system, not from the rail
             ' chosen in the combo box, so a missing stored rail is passed on as Nothing.
-            Me.KlemmsystemeFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Schiene)
+            Me.KlemmsystemeFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
 
             ' Klemmsystem suchen
-            If gestellsystem.Klemmsystem IsNot Nothing AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
+            If gestellsystem.Modulklemmen IsNot Nothing AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
                 For k As Integer = 0 To Me.ComboBoxMittelklemme.Items.Count - 1
-                    If CType(Me.ComboBoxMittelklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Klemmsystem) Then
+                    If CType(Me.ComboBoxMittelklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Modulklemmen) Then
                         ' Klemmsystem in der ComboBox gefunden
                         Me.ComboBoxMittelklemme.SelectedIndex = k
                         Exit For
@@ -154,12 +154,12 @@ Partial Public Class UserGestellsystem
                 Me.ComboBoxMittelklemme.SelectedIndex = 0
             End If
 
-            Me.EndklemmenFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Schiene)
+            Me.EndklemmenFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
 
             ' The end clamp list is matched against the same Klemmsystem as the middle clamp list.
-            If gestellsystem.Klemmsystem IsNot Nothing AndAlso Me.ComboBoxEndklemme.Items.Count > 0 Then
+            If gestellsystem.Modulklemmen IsNot Nothing AndAlso Me.ComboBoxEndklemme.Items.Count > 0 Then
                 For k As Integer = 0 To Me.ComboBoxEndklemme.Items.Count - 1
-                    If CType(Me.ComboBoxEndklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Klemmsystem) Then
+                    If CType(Me.ComboBoxEndklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Modulklemmen) Then
                         ' Klemmsystem in der ComboBox gefunden
                         Me.ComboBoxEndklemme.SelectedIndex = k
                         Exit For
@@ -173,8 +173,8 @@ Partial Public Class UserGestellsystem
 
             ' Without a stored rail, the rail chosen in the combo box is applied instead. If that
             ' list is empty, Nothing is passed on.
-            If gestellsystem.Schiene IsNot Nothing Then
-                Me.SchieneUebernehmen(gestellsystem.Schiene)
+            If gestellsystem.Modultraeger IsNot Nothing Then
+                Me.SchieneUebernehmen(gestellsystem.Modultraeger)
             Else
                 gewaehlteSchiene = Nothing
                 If Me.ComboBoxSchiene.SelectedIndex <> -1 Then
