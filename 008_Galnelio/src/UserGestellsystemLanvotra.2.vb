@@ -46,11 +46,11 @@ Partial Public Class UserGestellsystemLanvotra
 
         ' Systemvariante
         If g.IstEinlagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG.ToString()
         ElseIf g.IstZweilagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG.ToString()
         ElseIf g.IstPlan Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN.ToString()
             istPlan = True
         Else
             ' No known variant, so the first entry is shown.

@@ -135,7 +135,7 @@ Partial Public Class UserGestellsystemMiveTro
 
         ' The roof-covering key takes precedence only on a pitched roof. Otherwise a PFETTENDACH
         ' gets the purlin key and every other construction falls back to the rafter key.
-        If datenDachzeichnung.istSchraegdach AndAlso Me.istBefestiungAufDachEindeckung(DirectCast(Me.comboDachhaken.SelectedValue, Haken)) Then
+        If datenDachzeichnung.istSchraegdach(datenDachzeichnung.Dachart) AndAlso Me.istBefestiungAufDachEindeckung(DirectCast(Me.comboDachhaken.SelectedValue, Haken)) Then
             Me.labBefestigungsmittel.TextKey = "artikel.BefestigungDacheindeckung"
         ElseIf datenDachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
             Me.labBefestigungsmittel.TextKey = "artikel.BefestigungPfette"

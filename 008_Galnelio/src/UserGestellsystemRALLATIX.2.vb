@@ -22,7 +22,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         ' The combos must be filled before the matching loops below. Otherwise the stored
         ' selections find no items and fall back to the first entry.
-        initDacheindeckung(Daten.Dacheindeckung)
+        initDacheindeckung()
 
         ' A Nothing or foreign system type is replaced by a fresh default. Its tilt is seeded from
         ' the sun incidence angle.

@@ -366,8 +366,8 @@ Namespace Renvotro.Gestellsystem
             rty1 = DirectCast(p1, EinlagigesKlemmsystem)
             rty2 = DirectCast(p2, EinlagigesKlemmsystem)
 
-            If Not Schienentyp.Equals(rty1.Schienentyp, rty2.Schienentyp) Then Return False
-            If Not Dachkonstruktion.Equals(rty1.Dachkonstruktion, rty2.Dachkonstruktion) Then Return False
+            If Not Renvotro.Typ.Schienentyp.Equals(rty1.Schienentyp, rty2.Schienentyp) Then Return False
+            If Not Galnelio.Typ.Dachkonstruktion.Equals(rty1.Dachkonstruktion, rty2.Dachkonstruktion) Then Return False
 
             Return True
         End Function

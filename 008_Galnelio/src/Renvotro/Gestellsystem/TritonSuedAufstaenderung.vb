@@ -229,7 +229,7 @@ Partial Public Class TritonSuedAufstaenderung
         End If
 
         If Zeichnung.ListeModulfelder IsNot Nothing Then
-            For Each Modulfeld In Zeichnung.ListeModulfelder
+            For Each Modulfeld As Galnelio.Dachzeichnung.Data.Modulfield In Zeichnung.ListeModulfelder
                 ' maxModulAnzahl sums the side-by-side counts over all fields. The first hook item
                 ' adds both totals: 18 modules in two fields of 5 and 4 side by side gives 18 + 9
                 ' = 27.
