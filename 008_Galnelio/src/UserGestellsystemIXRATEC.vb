@@ -136,8 +136,8 @@ Partial Public Class UserGestellsystemIXRATEC
             If gestellsystem.SonnenEinfallwinkel_grad < 1 Or gestellsystem.SonnenEinfallwinkel_grad > 90 Then
                 Try
                     If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
-                        If getAktuellesDach().Gestellsystem.Winkel > 1 Then
-                            CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.Winkel
+                        If getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                            CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                             ' Leaves the whole method, which is safe only while the angle stays
                             ' the last step.
                             Exit Sub

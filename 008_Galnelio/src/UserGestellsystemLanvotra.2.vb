@@ -178,8 +178,8 @@ Partial Public Class UserGestellsystemLanvotra
             Try
 
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
-                    If getAktuellesDach().Gestellsystem.Neigung > 1 Then
-                        DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(getAktuellesDach().Gestellsystem.Neigung)
+                    If getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                        DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(getAktuellesDach().Gestellsystem.NeigungWinkel_Grad)
                         ' Leaving here skips nothing, since the tilt is the last step.
                         Exit Sub
                     End If

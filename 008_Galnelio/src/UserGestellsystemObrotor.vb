@@ -148,8 +148,8 @@ Partial Public Class UserGestellsystemObrotor
 
             Try
 
-                If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel > 1 Then
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel
+                If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                 Else
                     Me.Elternform.napNeigungswinkel.Value = ModPVscout.StandardNeigungswinkel
                 End If

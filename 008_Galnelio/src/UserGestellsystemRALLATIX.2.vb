@@ -210,9 +210,9 @@ Partial Public Class UserGestellsystemRALLATIX
 
             Try
 
-                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.Anstellwinkel > 1 Then
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
 
-                    Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
+                    Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
 
                 Else
 

@@ -73,7 +73,7 @@ Namespace LANDANEX.Gestellsystem
         Public m_GrundTraegerKurzeSchieneVerwenden As Boolean
         Public m_ModultragerTraegerKurzeSchieneVerwenden As Boolean
 
-        Public Property Klemme As LANDANEX.Artikel.Klemme Implements IGestellsystem.Klemme
+        Public Property Klemme As LANDANEX.Artikel.Klemme
             Get
                 Return m_Klemme
             End Get
@@ -82,7 +82,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property Befestigungsmittel As LANDANEX.Artikel.Haken Implements IGestellsystem.Befestigungsmittel
+        Public Property Befestigungsmittel As LANDANEX.Artikel.Haken
             Get
                 Return CType(m_Befestigungsmittel, LANDANEX.Artikel.Haken)
             End Get
@@ -91,7 +91,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Overridable Property Modul As Galnelio.Artikel.PVModul Implements IGestellsystem.Modul
+        Public Overridable Property Modul As Galnelio.Artikel.PVModul
             Get
                 Return m_Modul
             End Get
@@ -100,7 +100,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property Winddruck_kN_pro_m2 As Decimal Implements IGestellsystem.Winddruck_kN_pro_m2
+        Public Property Winddruck_kN_pro_m2 As Decimal
             Get
                 Return m_Winddruck_kN_pro_m2
             End Get
@@ -109,7 +109,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property SchneelastAmBoden_kN_pro_m2 As Decimal Implements IGestellsystem.SchneelastAmBoden_kN_pro_m2
+        Public Property SchneelastAmBoden_kN_pro_m2 As Decimal
             Get
                 Return m_SchneelastAmBoden_kN_pro_m2
             End Get
@@ -118,7 +118,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property Dachneigung_Grad As Decimal Implements IGestellsystem.Dachneigung_Grad
+        Public Property Dachneigung_Grad As Decimal
             Get
                 Return m_Dachneigung_Grad
             End Get
@@ -127,7 +127,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property Holzschraube As LANDANEX.Artikel.Schraube Implements IGestellsystem.Holzschraube
+        Public Property Holzschraube As LANDANEX.Artikel.Schraube
             Get
                 Return m_Holzschraube
             End Get
@@ -136,7 +136,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property HolzschraubeAktiv As Boolean Implements IGestellsystem.HolzschraubeAktiv
+        Public Property HolzschraubeAktiv As Boolean
             Get
                 Return m_HolzschraubeAktiv
             End Get
@@ -156,11 +156,11 @@ Namespace LANDANEX.Gestellsystem
         Public MustOverride ReadOnly Property MinimaleFelddimension_m As System.Drawing.SizeF Implements IGestellsystem.MinimaleFelddimension_m
         Public MustOverride ReadOnly Property IModulfeld() As Galnelio.Interface.Gestellsystem.IModulfeld Implements IGestellsystem.IModulfeld
 
-        Public MustOverride Function Copy() As Object
+        Public MustOverride Function Copy() As Object Implements IGestellsystem.Copy
 #End Region ' abstract Properties
 
 #Region "virtual Properties"
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze_m
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal Implements IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' The effective module height in the given orientation, with no gap added.
                 Return CDec(Me.ModulAbmessungEffektiv_m(p_Hochkant).Height)
@@ -177,12 +177,31 @@ Namespace LANDANEX.Gestellsystem
         End Property
 
 
-        Public Overridable ReadOnly Property Anstellwinkel_grad As Integer Implements IGestellsystem.Anstellwinkel_grad
+        Public Overridable ReadOnly Property Anstellwinkel_grad As Integer
             Get
                 ' CInt rounds half to even, so 12.5 degrees becomes 12 and 13.5 becomes 14.
                 Return CInt(Aufstaenderungswinkel_Grad)
             End Get
 
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
         End Property
 
         ''' <summary>
@@ -502,7 +521,7 @@ Namespace LANDANEX.Gestellsystem
         ''' <summary>
         ''' fügt das Modularray in die Dachgeometrie ein. 
         ''' </summary>
-        Public Overridable Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, ByVal roofElemente As Object) As Boolean
+        Public Overridable Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, ByVal roofElemente As Object) As Boolean Implements IGestellsystem.addModul
             Return False
 
         End Function
@@ -790,7 +809,7 @@ Namespace LANDANEX.Gestellsystem
         ''' <summary>
         ''' Ermittelt die Anzahl Haken, die pro Quadratmeter zulässig (empfohlen) sind für eine Dachkonstruktion
         ''' </summary>
-        Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+        Public Function getHakenProQm() As Decimal
             Dim anzahlHakenProQm As Double
 
             ' Two hooks over four portrait module heights times c_AnnahmeDachkonstruktionAbstand
@@ -808,7 +827,7 @@ Namespace LANDANEX.Gestellsystem
         ''' version2 follows the chosen clamp and is False when none is set. Returns True only when
         ''' both an end clamp and a matching middle clamp exist for Modul.
         ''' </summary>
-        Public Function gibtEsMittelUndEndKlemmen() As Boolean Implements IGestellsystem.gibtEsMittelUndEndKlemmen
+        Public Function gibtEsMittelUndEndKlemmen() As Boolean
             Dim version2 As Boolean = False
             If Me.Klemme Is Nothing = False Then
                 version2 = Me.Klemme.istVersion2
@@ -827,7 +846,7 @@ Namespace LANDANEX.Gestellsystem
         ''' Frameless modules ignore thickness, and any other frame type yields Nothing. p_PVModul
         ''' must not be Nothing when the clamp list has entries.
         ''' </summary>
-        Public Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As LANDANEX.Artikel.Klemme Implements IGestellsystem.getEndKlemme
+        Public Function getEndKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul) As LANDANEX.Artikel.Klemme
             For Each k As LANDANEX.Artikel.Klemme In LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen
                 If k.ArtikelIstVerfuegbar = False Then
                     Continue For
@@ -861,7 +880,7 @@ Namespace LANDANEX.Gestellsystem
         ''' Als Mittelklemme bezeichnen wir eine Vorgefertigte Stecklemme, die bei Spezialmodulen als
         ''' MittelKlemme verwendet wird.
         ''' </summary>
-        Public Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal _version2 As Boolean) As LANDANEX.Artikel.Klemme Implements IGestellsystem.getMittelKlemme
+        Public Function getMittelKlemme(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal _version2 As Boolean) As LANDANEX.Artikel.Klemme
             ' Matches middle clamps by frame type and, for framed modules, thickness like
             ' getEndKlemme. istVersion2 must also equal _version2.
             For Each k As LANDANEX.Artikel.Klemme In LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen

@@ -118,7 +118,7 @@ Namespace LANDANEX.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return Me.getHakenProQm()
             End Get
@@ -166,7 +166,7 @@ Namespace LANDANEX.Gestellsystem
         End Property
 
         Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, _
-                                                                                    ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+                                                                                    ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The cast selects the single-argument overload; p_MaxDKAbstand_m and
                 ' p_DK_Vertikal have no effect on the result.

@@ -89,14 +89,14 @@ Partial Public Class EinlegesystemZweilagig
 
 #Region "Properties"
 
-    Public ReadOnly Property EndklemmAbstand_m() As Decimal
+    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
         Get
             Return c_ENDKLEMMABSTAND_M
         End Get
 
     End Property
 
-    Public ReadOnly Property HakenProQm() As Decimal
+    Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
         Get
             Return Me.getHakenProQm()
         End Get
@@ -108,7 +108,7 @@ Partial Public Class EinlegesystemZweilagig
         End Get
 
     End Property
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandErsteDimension_m
         Get
 
 
@@ -150,14 +150,14 @@ Partial Public Class EinlegesystemZweilagig
         End Get
     End Property
 
-    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal
+    Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.SchienenbreiteEindimensional_m
         Get
 
             Return 0.1
 
         End Get
     End Property
-    Public ReadOnly Property Toleranz_m() As Decimal
+    Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.Toleranz_m
         Get
             Return c_TOLERANZ_M
         End Get
@@ -167,7 +167,7 @@ Partial Public Class EinlegesystemZweilagig
             Return getAuskragungKragarmZweidimensional_m(True)
         End Get
     End Property
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandZweiteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.MaximalerBefestigungsMittelabstandZweiteDimension_m
 
         Get
 
@@ -195,7 +195,7 @@ Partial Public Class EinlegesystemZweilagig
         End Get
     End Property
 
-    Public ReadOnly Property SchienenbreiteZweindimensional_m() As Decimal
+    Public ReadOnly Property SchienenbreiteZweindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.SchienenbreiteZweindimensional_m
         Get
             Return 0.1
         End Get
@@ -496,7 +496,7 @@ Partial Public Class EinlegesystemZweilagig
     Private Sub SchienenInStuecklisteHinzufuegen(ByRef r_stueLi As List(Of Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem), ByVal p_Schienen As List(Of Galnelio.Dachzeichnung.BedarfsListe.BedarfslisteItem), ByVal p_SchienenTyp As LANDANEX.Typ.Schienentyp, ByVal dach_id As Integer)
         Dim l_Schienen As List(Of LANDANEX.Artikel.Schiene)
 
-        l_Schienen = LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchiene(p_SchienenTyp)
+        l_Schienen = LANDANEX.Datenbank.ModDatenbank.ErzeugeSchienenMitGleichemTypFromDatabase(p_SchienenTyp)
 
         Dim l_reststuecke As List(Of Decimal)
         Dim l_reststuecke_mm As Decimal

@@ -536,7 +536,7 @@ Namespace LANDANEX.Gestellsystem
 
         End Function
 
-        Public Sub setPVModul() Implements IEindimensionalesGestellsystem.setPVModul
+        Public Sub setPVModul()
             Dim ModulIndex As Integer
             Try
                 Dim listeModule As List(Of Galnelio.Artikel.PVModul) = ModPVscout.getPVModulDatabase()

@@ -47,7 +47,7 @@ Namespace LANDANEX.Gestellsystem
             End Set
         End Property
 
-        Public Property Dachkonstruktion() As Galnelio.Typ.Dachkonstruktion Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Dachkonstruktion
+        Public Property Dachkonstruktion() As Galnelio.Typ.Dachkonstruktion
             Get
                 Return m_Dachkonstruktion
             End Get
@@ -101,19 +101,19 @@ Namespace LANDANEX.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 Return c_ENDKLEMMABSTAND_M
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return Me.getHakenProQm()
             End Get
         End Property
 
-        Public ReadOnly Property KragarmEindimensional_m() As Decimal
+        Public ReadOnly Property KragarmEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.KragarmEindimensional_m
             Get
                 ' The flag is passed on as the orientation. Only PFETTENDACH gives False, every
                 ' other roof construction gives True.
@@ -136,7 +136,7 @@ Namespace LANDANEX.Gestellsystem
         ''' Falls back to 1.8 m when there is no rail type, no load table or no table values. A
         ''' negative table value is returned as 0.
         ''' </summary>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 If Me.Schienentyp Is Nothing Then
                     Return 1.8D
@@ -166,7 +166,7 @@ Namespace LANDANEX.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal
+        Public ReadOnly Property MaximaleSchienenlaenge_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximaleSchienenlaenge_m
             Get
                 Return Me.c_MAX_SCHIENENLAENGE_M
             End Get

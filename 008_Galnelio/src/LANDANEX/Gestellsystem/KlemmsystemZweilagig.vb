@@ -47,7 +47,7 @@ Namespace LANDANEX.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm As Decimal
+        Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.HakenProQm
             Get
                 Return getHakenProQm()
             End Get

@@ -131,7 +131,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' gibt den Abstand vom Modulanfang/-ende bis und mit Modulanfang/-ende im übernächsten Feld gleicher Ausrichtung zurück.
         ''' </summary>
-        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal
+        Public Overridable ReadOnly Property AbstandModulspitzeZuModulspitze(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.AbstandModulspitzeZuModulspitze
             Get
                 ' In the base this is only the effective module height; derived systems can
                 ' override it.
@@ -142,7 +142,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' Gibt den Aufstaenderungswinkel zurück.
         ''' </summary>
-        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As Decimal
+        Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 ' The base has no tilt; derived systems can override this.
                 Return 0.0
@@ -158,9 +158,28 @@ Namespace Renvotro.Gestellsystem
         End Property
 
         ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Gibt den miniamlen horizontalen Abstand zweier Befestigungsmittel zurück
         ''' </summary>
-        Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal
+        Public ReadOnly Property MindestBefestigungsmittelabstandHorizontal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandHorizontal_m
             Get
                 Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
             End Get
@@ -169,7 +188,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' Gibt den miniamlen vertikalen Abstand zweier Befestigungsmittel zurück
         ''' </summary>
-        Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal
+        Public ReadOnly Property MindestBefestigungsmittelabstandVertikal_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MindestBefestigungsmittelabstandVertikal_m
             Get
                 Return c_MINDEST_BEFESTIGUNGSMITTEL_ABSTAND_M
             End Get
@@ -178,7 +197,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' gibt die Modulmasse inkl. Befestigungsmittel zurück. Höhe gibt den Abstand Spitze Normalmodul zu Spitze Hochformatmodul an.(unter Berücksichtigung erweiteter Bemassung des Moduls)
         ''' </summary>
-        Public Overridable ReadOnly Property ModulAbmessungEffektiv_m(p_Hochkant As Boolean) As SizeF
+        Public Overridable ReadOnly Property ModulAbmessungEffektiv_m(p_Hochkant As Boolean) As SizeF Implements Galnelio.Interface.Gestellsystem.IGestellsystem.ModulAbmessungEffektiv_m
             Get
                 ' Width and height swap with p_Hochkant. For example, a 1650 × 990 mm module gives
                 ' 0.99 × 1.65 m upright and 1.65 × 0.99 m across. Converting to Single can lose
@@ -190,7 +209,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' Gibt die Abmessung der befestigungsmittel zurück (vorerst immer- 0.1m)
         ''' </summary>
-        Public Overridable ReadOnly Property Befestigungsmittelabmessung_m() As SizeF
+        Public Overridable ReadOnly Property Befestigungsmittelabmessung_m() As SizeF Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Befestigungsmittelabmessung_m
             Get
                 ' Uses its own literal, not c_BEFESTIGUNGSSMITTEL_BREITE_M or HOEHE_M, so changing
                 ' those constants does not change this size.
@@ -205,12 +224,12 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' gibt den minimalen Abstand 2er Befestigungsmittel zurück, ohne dass sich die Module überlappen
         ''' </summary>
-        Public MustOverride ReadOnly Property HorizontalAbstand_m(p_Hochkant As Boolean) As Decimal
+        Public MustOverride ReadOnly Property HorizontalAbstand_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HorizontalAbstand_m
 
         Public MustOverride ReadOnly Property QuermontageMoeglich(p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion) As Boolean _
             Implements Galnelio.Interface.Gestellsystem.IGestellsystem.QuermontageMoeglich
 
-        Public MustOverride ReadOnly Property VertikalAbstand_m(p_Hochkant As Boolean) As Decimal
+        Public MustOverride ReadOnly Property VertikalAbstand_m(p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.VertikalAbstand_m
 
         Public MustOverride ReadOnly Property MaximaleFelddimension_m() As SizeF _
             Implements Galnelio.Interface.Gestellsystem.IGestellsystem.MaximaleFelddimension_m

@@ -21,7 +21,7 @@ Namespace Renvotro.Gestellsystem
         Private m_MaterialDicke_mm As Double
         Private m_IstChronos As Boolean
 
-        Public Property Schienentyp() As Renvotro.Typ.Schienentyp Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Schienentyp
+        Public Property Schienentyp() As Renvotro.Typ.Schienentyp
             Get
                 Return m_Schienentyp
             End Get
@@ -109,7 +109,7 @@ Namespace Renvotro.Gestellsystem
         ''' <summary>
         ''' Der maximale Abstand der Klemmen ist Modulabhänig
         ''' </summary>
-        Public ReadOnly Property EndklemmAbstand_m() As System.Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As System.Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 ' Falls back to 0.03 m when no end clamp is found for the module. Otherwise the
                 ' clamp's module distance is converted from mm to m, for example 25 mm gives 0.025
@@ -126,7 +126,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property HakenProQm() As Decimal
+        Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Return MyBase.getHakenProQm()
             End Get
@@ -138,7 +138,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The maximum fastener spacing comes from the rail type's load table for roof
                 ' pitch, module height, wind pressure and snow load. A negative table value is
@@ -148,7 +148,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' The spacing and orientation arguments are ignored. The result depends only on
                 ' p_Hochkant.
@@ -206,7 +206,7 @@ Namespace Renvotro.Gestellsystem
 
         End Property
 
-        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal
+        Public ReadOnly Property SchienenbreiteEindimensional_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.SchienenbreiteEindimensional_m
             Get
                 Return 0.1@
             End Get

@@ -105,7 +105,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property EndklemmAbstand_m() As Decimal
+        Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
             Get
                 If Me.getEndKlemme(Modul, False) Is Nothing Then
                     ' Used when no end clamp is found for the module.
@@ -158,7 +158,7 @@ Namespace Renvotro.Gestellsystem
         ''' True = der Mittelabstand des Befestigungsmittels in der ersten Dimension welcher die Bohrlöcher in der 1. Dimension verdeckt wenn das Modul Hochkant montiert wurde
         ''' False = der Mittelabstand des Befestigungsmittels in der ersten Dimension welcher die Bohrlöcher in der 1. Dimension verdeckt wenn das Modul Querkant montiert wurde
         ''' </param>
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 ' Negative table values are raised to 0, so the result is never below zero.
                 Return Math.Max(Me.Schienentyp.StatikWerteTabelle.getTabellenwert( _
@@ -169,7 +169,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal
+        Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean, ByVal p_MaxDKAbstand_m As Decimal, ByVal p_DK_Vertikal As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
             Get
                 Return Me.MaximalerBefestigungsMittelabstandErsteDimension_m(p_Hochkant)
             End Get
@@ -196,7 +196,7 @@ Namespace Renvotro.Gestellsystem
             End Get
         End Property
 
-        Public ReadOnly Property Toleranz_m() As Decimal
+        Public ReadOnly Property Toleranz_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.Toleranz_m
             Get
                 Return c_TOLERANZ_M
             End Get

@@ -118,7 +118,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
         End Get
     End Property
 
-    Public ReadOnly Property EndklemmAbstand_m() As Decimal
+    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             If getEndKlemme(Modul, True) Is Nothing Then
                 Return c_ENDKLEMMABSTAND_M
@@ -158,7 +158,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
     End Property
     
 
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
 
         Get
             Dim maxDKAbstand As Decimal

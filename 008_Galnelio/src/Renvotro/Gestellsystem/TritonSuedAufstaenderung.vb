@@ -292,13 +292,13 @@ Partial Public Class TritonSuedAufstaenderung
 
 #Region " Properties Gestellsystem "
 
-    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.EndklemmAbstand_m
+    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             Return 0
         End Get
     End Property
 
-    Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.HakenProQm
+    Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
         Get
             Return 0
         End Get
@@ -457,7 +457,7 @@ Partial Public Class TritonSuedAufstaenderung
         End If
         Return True
     End Function
-    Public Sub setPVModul() Implements Galnelio.Interface.Gestellsystem.IGestellsystem.setPVModul
+    Public Sub setPVModul()
         Try
             ' Only a Yes answer replaces the module. On No, the module that failed
             ' PVModulzugelassen stays set.

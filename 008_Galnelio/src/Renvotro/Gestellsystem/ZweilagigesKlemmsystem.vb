@@ -49,7 +49,7 @@ Partial Public Class ZweilagigesKlemmsystem
     ''' </summary>
     ''' <value></value>
     ''' <returns></returns>
-    Public ReadOnly Property EndklemmAbstand_m As Decimal
+    Public ReadOnly Property EndklemmAbstand_m As Decimal Implements Galnelio.Interface.Gestellsystem.IZweidimensionalesGestell.EndklemmAbstand_m
         Get
             ' With no end clamp for the module, the fixed 33 mm gap is used; otherwise the clamp's
             ' gap in millimetres is converted, e.g. 33 mm gives 0.033 m.

@@ -58,7 +58,7 @@ Namespace Renvotro.Gestellsystem
         ''' effects of the cantilevers and the two-row minimum hardly count. The result depends only
         ''' on module size, gaps and the table spacings, not on any real field.
         ''' </summary>
-        Public ReadOnly Property HakenProQm As Decimal
+        Public ReadOnly Property HakenProQm As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
             Get
                 Dim anzahlModule As Integer = 100
                 Dim anzahlSpalten As Integer = anzahlModule

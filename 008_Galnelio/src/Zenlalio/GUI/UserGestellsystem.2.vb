@@ -280,8 +280,8 @@ Partial Public Class UserGestellsystem
             ' assignments run inside this Try.
             Try
                 If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz IsNot Nothing AndAlso PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem IsNot Nothing Then
-                    If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung > 1 Then
-                        CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.Neigung)
+                    If PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.NeigungWinkel_Grad > 1 Then
+                        CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(PVscout.Dachzeichnung.DatenDachzeichnung.Instanz.Gestellsystem.NeigungWinkel_Grad)
                         ' Returning here is only possible because the tilt is the last step of the
                         ' method.
                         Exit Sub
