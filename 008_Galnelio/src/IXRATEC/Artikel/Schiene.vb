@@ -85,9 +85,9 @@ Partial Public Class Schiene
             Case Schiene.c_XML_ELEMENT_SET
                 Me.ReadXml(p_reader)
             Case Schiene.c_XML_ELEMENT_STANGE
-                Me.m_IstStange = p_reader.ReadElementString.XMLStringToBoolean(False)
+                Me.m_IstStange = XMLStringToBoolean(p_reader.ReadElementString, False)
             Case Schiene.c_XML_ELEMENT_LAENGE
-                Me.m_SchienenLaenge_mm = p_reader.ReadElementString.XMLStringToDouble(0)
+                Me.m_SchienenLaenge_mm = XMLStringToDouble(p_reader.ReadElementString, 0)
             Case Schiene.c_XML_ELEMENT_SCHIENENTYP
                 ' A fresh instance is created so that values from an earlier type are not mixed
                 ' into the new one.

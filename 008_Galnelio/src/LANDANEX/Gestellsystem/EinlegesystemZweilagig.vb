@@ -9,6 +9,8 @@ Partial Public Class EinlegesystemZweilagig
 
 
 #Region "Konstanten"
+    Private Const c_XML_ELEMENT_MODULTRAEGERSCHIENENTYP As String = "ModulTraegerschienentyp"
+    Private Const c_XML_ELEMENT_GRUNDTRAEGERSCHIENENTYP As String = "GrundTraegerschienentyp"
 
     ''' <summary>
     ''' The shared constructor runs once, before the class is first used. It fills the Private

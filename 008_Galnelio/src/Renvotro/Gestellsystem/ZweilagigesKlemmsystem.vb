@@ -20,6 +20,9 @@ Partial Public Class ZweilagigesKlemmsystem
     End Sub
 
 
+    Private m_ModulTraegerschienentyp As Renvotro.Typ.Schienentyp
+    Private m_GrundTraegerschienentyp As Renvotro.Typ.Schienentyp
+
     Public Property ModulTraegerschienentyp As Renvotro.Typ.Schienentyp
         Get
             Return m_ModulTraegerschienentyp

@@ -34,6 +34,13 @@ Partial Public Class Blech
         Art = p_Art
     End Sub
 
+    ''' <summary>
+    ''' Kopie eines Blechs (Copy/Clone): Dicke und Art.
+    ''' </summary>
+    Public Sub New(ByVal p_Blech As Blech)
+        Me.New(p_Blech.Blechdicke_mm, p_Blech.Art)
+    End Sub
+
 #End Region
 
 #Region "Properties"
