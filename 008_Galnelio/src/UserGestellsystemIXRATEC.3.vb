@@ -54,17 +54,17 @@ Partial Public Class UserGestellsystemIXRATEC
             ' missing or unknown frame offers every clamp system.
             Case p_PVModul Is Nothing, Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen, p_PVModul.ModulRahmen Is Nothing
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsysteme
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsysteme
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
             Case Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmen
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsystemeRahmen
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
             Case p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS, p_PVModul.ModulRahmen.ToString = ""
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmenlos
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsystemeRahmenlos
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
         End Select

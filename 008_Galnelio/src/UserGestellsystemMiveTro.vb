@@ -252,7 +252,7 @@ Partial Public Class UserGestellsystemMiveTro
             ' preselected, so SelectedItem can stay Nothing.
             If l_Schraube Is Nothing Then Continue For
             If Not l_Schraube.IstAuSortiment Then Continue For
-            If l_Schraube.SchraubenArt <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
+            If l_Schraube.Schraubentyp <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
             Me.cbSchrauben.Items.Add(l_Schraube)
         Next
     End Sub

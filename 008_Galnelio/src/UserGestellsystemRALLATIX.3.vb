@@ -202,20 +202,20 @@ Partial Public Class UserGestellsystemRALLATIX
         ' no selection.
         If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen OrElse p_PVModul.ModulRahmen = Nothing Then
             ' ohne Rahmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getAlle()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsysteme()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
         ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen Then
             ' mit Rahmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmen()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmen()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
         ElseIf p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.ModulRahmen.ToString() = "" Then
             ' rahmenlos
             'modulspezifische Auswahl von Zubehör, hier rahmenlose Klemmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmenlos()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
         End If

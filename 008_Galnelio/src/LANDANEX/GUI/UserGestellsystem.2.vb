@@ -144,8 +144,8 @@ Partial Public Class UserGestellsystem
         ' to the current system's angle when that is above 1, otherwise to the standard angle.
         If gS.SonnenEinfallwinkel_grad < 1 Or gS.SonnenEinfallwinkel_grad > 90 Then
             Try
-                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem.AutoWinkel > 1 Then
-                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().Gestellsystem.NeigungWinkel_Grad)
                 Else
                     DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
                 End If

@@ -20,20 +20,20 @@ Partial Class UserGestellsystemAuslastung
             If TypeOf Me.comboModulKlemmen.SelectedItem Is elmenia.Typ.Klemmsystem Then
 
                 Dim klemme = DirectCast(Me.comboModulKlemmen.SelectedItem, elmenia.Typ.Klemmsystem)
-                If klemme.Bild <> "" Then
-                    ' Bild is used as the name of a resource embedded in this assembly. If no such
+                If klemme.NameResourceStreamIcon <> "" Then
+                    ' NameResourceStreamIcon is used as the name of a resource embedded in this assembly. If no such
                     ' resource exists, creating the bitmap fails and the catch below hides the
                     ' picture.
-                    Me.picKlemmenansicht.Image = New System.Drawing.Bitmap(Me.GetType().Assembly.GetManifestResourceStream(klemme.Bild))
+                    Me.picKlemmenansicht.Image = New System.Drawing.Bitmap(Me.GetType().Assembly.GetManifestResourceStream(klemme.NameResourceStreamIcon))
                     Me.picKlemmenansicht.Visible = True
                 Else
                     Me.picKlemmenansicht.Visible = False
                 End If
 
                 Me.lblKlemme.Enabled = True
-                Me.lblKlemme.Text = klemme.Bezeichnung.ToString()
+                Me.lblKlemme.Text = klemme.ToString()
                 Me.txtKlemme.Enabled = True
-                Me.txtKlemme.Text = klemme.Bezeichnung.ToString()
+                Me.txtKlemme.Text = klemme.ToString()
             End If
         Catch ex As Exception
             ' Clearing first means the box shows only this error.
