@@ -122,7 +122,7 @@ Namespace IXRATEC.Artikel
             Return True
         End Function
 
-        Public Shadows Function Equals(ByVal p_obj As Schraube) As Boolean
+        Public Overloads Function Equals(ByVal p_obj As Schraube) As Boolean
             Return Equals(Me, p_obj)
         End Function
         Public Overrides Function ToString() As String

@@ -163,9 +163,9 @@ Partial Public Class Profil
     Public Overloads Sub CopyTo(ByRef p_MelvaToArtikel As Object, ByVal onlyBaseClass As Boolean)
 
         If onlyBaseClass = True Then
-            Welvotia.Artikel.ModPVscout.CopySpezial2(Me, p_MelvaToArtikel, onlyBaseClass)
+            Global.ModPVscout.CopySpezial2(Me, p_MelvaToArtikel, onlyBaseClass)
         Else
-            Welvotia.Artikel.ModPVscout.CopySpezial(Me, p_MelvaToArtikel, onlyBaseClass, Nothing)
+            Global.ModPVscout.CopySpezial(Me, p_MelvaToArtikel, onlyBaseClass, Nothing)
         End If
 
     End Sub
