@@ -1,4 +1,3 @@
-Namespace PVscout
 ''' <summary>
 ''' Designer-Teil: die Steuerelemente, die der Code dieser Oberfläche benutzt und die kein anderer Teil deklariert.
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
@@ -6,7 +5,6 @@ Namespace PVscout
 Partial Class UserGestellsystemCalnovia
     Friend WithEvents chkAlugrid100Option As New Galnelio.Controls.ComboBox
     Friend WithEvents chkAlugridOption As New Galnelio.Controls.ComboBox
-    Friend WithEvents comboGestellsystemTyp As New Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents lblAlugrid100Beschreibung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAlugrid100Titel As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAlugridBeschreibung As New Galnelio.Controls.LabelLanguage
@@ -23,4 +21,3 @@ Partial Class UserGestellsystemCalnovia
     Friend WithEvents pnlGestellsystemBauform As New Galnelio.Controls.Panel
     Friend WithEvents pnlStandard As New Galnelio.Controls.Panel
 End Class
-End Namespace

@@ -5,7 +5,6 @@ Imports Galnelio.Artikel
 Imports Galnelio.Konverter
 Imports Galnelio.Typ
 
-Namespace PVscout
 Partial Public Class UserGestellsystemCalnovia
     Inherits Galnelio.UserControl
     Implements IUserGestellsystemTyp
@@ -151,7 +150,7 @@ Partial Public Class UserGestellsystemCalnovia
 
             ComboTraegerProfilArt.Rows.Clear()
 
-            Dim zeichnung As Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.AktiveDachzeichnung, Dachzeichnung.DatenDachzeichnung)
+            Dim zeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.AktiveDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
 
             Dim moeglicheRailtyp As List(Of Calnovia.Artikel.Schiene) = ModDatenbankCalnovia.getDatabaseSchieneCalnovia()
             ' Leaving here leaves the combo empty, because its rows were already cleared.
@@ -163,14 +162,14 @@ Partial Public Class UserGestellsystemCalnovia
             '-------------------------------------
             ' Dropbox Träger initialisieren
             '-------------------------------------
-            If CType(ComboGestellsystemTyp.GetData(), Gestellsystem.Gestellsystemtyp) = Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX AndAlso CType(ComboDachhaken.GetData(), Calnovia.Artikel.Haken).IstSingleFixMitSchiene Then 'Single Fix
+            If CType(ComboGestellsystemTyp.GetData(), PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX AndAlso CType(ComboDachhaken.GetData(), Calnovia.Artikel.Haken).IstSingleFixMitSchiene Then 'Single Fix
                 nach_auswahl_verfuegbare_traeger = CType(Calnovia.Typ.TraegerProfilArt.getSingleFixTraeger(), Calnovia.Typ.TraegerProfilArt())
                 If nach_auswahl_verfuegbare_traeger Is Nothing Then Exit Sub
 
                 For Each profilart As Calnovia.Typ.TraegerProfilArt In nach_auswahl_verfuegbare_traeger
                     ComboTraegerProfilArt.Rows.Add(profilart)
                 Next
-            ElseIf CType(ComboGestellsystemTyp.GetData(), Gestellsystem.Gestellsystemtyp) = Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ Then 'Fix Z
+            ElseIf CType(ComboGestellsystemTyp.GetData(), PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ Then 'Fix Z
                 nach_auswahl_verfuegbare_traeger = CType(Calnovia.Typ.TraegerProfilArt.getFixZTraeger(), Calnovia.Typ.TraegerProfilArt())
                 If nach_auswahl_verfuegbare_traeger Is Nothing Then Exit Sub
 
@@ -226,4 +225,3 @@ Partial Public Class UserGestellsystemCalnovia
     End Sub
 #End Region
 End Class
-End Namespace

@@ -7,7 +7,6 @@ Imports Galnelio.Druck
 Imports Galnelio.Typ
 Imports Galnelio.Dachzeichnung.Data
 
-Namespace PVscout
 Partial Public Class UserGestellsystemMiveTro
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
@@ -45,4 +44,3 @@ Partial Public Class UserGestellsystemMiveTro
     End Class
 
 End Class
-End Namespace

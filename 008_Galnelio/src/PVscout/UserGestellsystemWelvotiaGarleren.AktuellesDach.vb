@@ -1,4 +1,3 @@
-Namespace PVscout
 Partial Public Class UserGestellsystemWelvotiaGarleren
 
     ''' <summary>
@@ -11,4 +10,3 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     End Property
 
 End Class
-End Namespace

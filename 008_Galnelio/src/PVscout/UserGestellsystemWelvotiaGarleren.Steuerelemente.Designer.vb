@@ -1,11 +1,9 @@
-Namespace PVscout
 ''' <summary>
 ''' Designer-Teil: die Steuerelemente, die der Code dieser Oberfläche benutzt und die kein anderer Teil deklariert.
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
 Partial Class UserGestellsystemWelvotiaGarleren
     Friend WithEvents cbOberflaeche As New Galnelio.Controls.ComboBox
-    Friend WithEvents cbVerblechung As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbVerblechungSeitlich As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents coTraufschuerze As New Galnelio.Controls.ComboBox
     Friend WithEvents coTraufSchuerzenZuschnitten As New Galnelio.Controls.ComboBox
@@ -23,4 +21,3 @@ Partial Class UserGestellsystemWelvotiaGarleren
     Friend WithEvents txtAbstandUnten As New Galnelio.Controls.TextBox
     Friend WithEvents txtEindeckungsHoehe As New Galnelio.Controls.TextBox
 End Class
-End Namespace

@@ -2,7 +2,6 @@ Imports Galnelio
 
 Imports PVscout.Dachzeichnung
 
-Namespace PVscout
 Partial Public Class UserGestellsystemWelvotiaGarleren
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
@@ -219,11 +218,11 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     ''' stores the form reference and does not move the control. Calls through a base-typed
     ''' reference still reach Control.Parent.
     ''' </summary>
-    Public Shadows Property Parent() As PVscout.FrmGestellsystem
+    Public Shadows Property Parent() As FrmGestellsystem
         Get
             Return Me.m_Parent
         End Get
-        Set(ByVal value As PVscout.FrmGestellsystem)
+        Set(ByVal value As FrmGestellsystem)
             Me.m_Parent = value
         End Set
     End Property
@@ -261,4 +260,3 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     End Sub
 
 End Class
-End Namespace
