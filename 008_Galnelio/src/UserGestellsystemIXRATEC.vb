@@ -27,7 +27,7 @@ Partial Public Class UserGestellsystemIXRATEC
             .cboKlemmsystemBezeichnung.Enabled = Not flachdach
 
             aufgestaendert = False
-            .Gestellsystemarten_Einlesen(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
+            .initGestellsystemTyp(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
 
             If gestellsystem.IstRelay Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
@@ -52,7 +52,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' Each list is refilled before the saved value is looked up, so the filling must come
             ' first.
-            .HakenEinlesen(dd.Dacheindeckung)
+            .initDachhaken(dd.Dacheindeckung)
 
             If gestellsystem.Dachhaken IsNot Nothing Then
                 If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
@@ -77,7 +77,7 @@ Partial Public Class UserGestellsystemIXRATEC
                 End If
             End If
 
-            .Schienentypen_Einlesen()
+            .initSchienen()
 
             If gestellsystem.Modultraeger IsNot Nothing Then
                 If .cboSchienentyp.Items.Count > 0 Then
@@ -97,7 +97,7 @@ Partial Public Class UserGestellsystemIXRATEC
             End If
 
             ' The clamp systems offered depend on the PV module chosen in the parent form.
-            .Klemmsysteme_Einlesen(CType(.ParentForm, FrmGestellsystem).PVModul)
+            .initKlemmen(CType(.ParentForm, FrmGestellsystem).PVModul)
 
             If gestellsystem.Modulklemmen IsNot Nothing Then
                 If .cboKlemmsystem.Items.Count > 0 Then

@@ -218,7 +218,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     ''' stores the form reference and does not move the control. Calls through a base-typed
     ''' reference still reach Control.Parent.
     ''' </summary>
-    Public Shadows Property Parent() As FrmGestellsystem
+    Public Shadows Property Parent() As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
         Get
             Return Me.m_Parent
         End Get

@@ -103,7 +103,7 @@ Partial Public Class UserGestellsystem
 
             ' Rails are filled only after the hook is chosen, so each step works on the lists left
             ' by the step before.
-            Me.SchienenFuellen()
+            Me.initSchienen()
 
             ' Schiene suchen
             If gestellsystem.Modultraeger IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
@@ -137,7 +137,7 @@ Partial Public Class UserGestellsystem
 
             ' The clamp lists are built from the rail stored in the system, not from the rail
             ' chosen in the combo box, so a missing stored rail is passed on as Nothing.
-            Me.KlemmsystemeFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
+            Me.initKlemmen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
 
             ' Klemmsystem suchen
             If gestellsystem.Modulklemmen IsNot Nothing AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
