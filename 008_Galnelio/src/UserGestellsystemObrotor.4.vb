@@ -86,7 +86,7 @@ Partial Public Class UserGestellsystemObrotor
 #Region "Init"
     Private Sub initAttikaAktivieren()
         Me.comboAttikaAktivieren.Items.Clear()
-        Dim tmpObjects As Object() = CType(Galnelio.Typ.Typ.getJaNeinAsObject(), Object())
+        Dim tmpObjects As Object() = CType(Galnelio.Typ.Entscheidung.getEntscheidungen(), Object())
         For i As Int32 = 0 To tmpObjects.Length - 1
             Me.comboAttikaAktivieren.Items.Add(CType(tmpObjects(i), Galnelio.Typ.Entscheidung))
         Next i
@@ -99,7 +99,7 @@ Partial Public Class UserGestellsystemObrotor
 
     Private Sub initBallastgewichte_und_ArtikelOptionen()
         Me.comboBallastgewichtEinschalten.Items.Clear()
-        Dim tmpObjects As Object() = CType(Galnelio.Typ.Typ.getJaNeinAsObject(), Object())
+        Dim tmpObjects As Object() = CType(Galnelio.Typ.Entscheidung.getEntscheidungen(), Object())
         For i As Int32 = 0 To tmpObjects.Length - 1 Step 1
             Me.comboBallastgewichtEinschalten.Items.Add(CType(tmpObjects(i), Galnelio.Typ.Entscheidung))
         Next i
@@ -108,7 +108,7 @@ Partial Public Class UserGestellsystemObrotor
         End If
 
         Me.comboVorgabeErzwingenAttika.Items.Clear()
-        Dim tmpObjectsVorgabe As Object() = CType(Galnelio.Typ.Typ.getJaNeinAsObject(), Object())
+        Dim tmpObjectsVorgabe As Object() = CType(Galnelio.Typ.Entscheidung.getEntscheidungen(), Object())
         For i As Int32 = 0 To tmpObjectsVorgabe.Length - 1 Step 1
             Me.comboVorgabeErzwingenAttika.Items.Add(CType(tmpObjectsVorgabe(i), Galnelio.Typ.Entscheidung))
         Next i
@@ -147,7 +147,7 @@ Partial Public Class UserGestellsystemObrotor
             Me.comboAnzahlSteinGroessen.Enabled = True
             ' The stone size list is rebuilt each time ballast is switched on, and the first mode
             ' is then selected.
-            Me.initAnzahlSteinGroessen()
+            Me.initSteinGroessen()
             If (Me.comboAnzahlSteinGroessen.Items.Count > 0) Then
                 Me.comboAnzahlSteinGroessen.SelectedIndex = 0
             End If
