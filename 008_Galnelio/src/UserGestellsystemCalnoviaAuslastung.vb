@@ -241,7 +241,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 If AktuellesProjekt IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem.Neigungswinkel > 1 Then
                     DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
                 Else
-                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Voreinstellung.Neigungswinkel)
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch exp As Exception
                 DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("Konnte Gestellauslastung nicht berechnen")

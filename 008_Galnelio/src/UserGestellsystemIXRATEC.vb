@@ -132,7 +132,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' An angle outside 1 to 90 counts as unset. It then falls back to the current
             ' drawing's rack angle, taken over only when above 1, and otherwise to
-            ' StandardNeigungswinkel.
+            ' the project's standard sun angle (getSonnenEinfallsWinkel_grad).
             If gestellsystem.SonnenEinfallwinkel_grad < 1 Or gestellsystem.SonnenEinfallwinkel_grad > 90 Then
                 Try
                     If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
@@ -143,7 +143,7 @@ Partial Public Class UserGestellsystemIXRATEC
                             Exit Sub
                         End If
                     End If
-                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = StandardNeigungswinkel
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 Catch ex As Exception
                     CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
                 End Try

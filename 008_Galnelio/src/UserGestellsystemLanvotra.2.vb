@@ -185,7 +185,7 @@ Partial Public Class UserGestellsystemLanvotra
                     End If
                 End If
 
-                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(StandardNeigung)
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
 
             Catch ex As Exception
                 DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")

@@ -151,7 +151,7 @@ Partial Public Class UserGestellsystemObrotor
                 If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
                     Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                 Else
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.StandardNeigungswinkel
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 End If
 
             Catch ex As Exception

@@ -216,7 +216,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
                 Else
 
-                    Parent.numSonnenEinfallwinkel_grad.Value = StandardAnstellwinkel()
+                    Parent.numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
 
                 End If
 

@@ -147,7 +147,7 @@ Partial Public Class UserGestellsystem
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
                     DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().Gestellsystem.NeigungWinkel_Grad)
                 Else
-                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch ex As Exception
                 DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")

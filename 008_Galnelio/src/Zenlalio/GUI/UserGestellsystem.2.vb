@@ -287,7 +287,7 @@ Partial Public Class UserGestellsystem
                         Exit Sub
                     End If
                 End If
-                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(PVscout.Dachzeichnung.BaseGestellsystem.StandardNeigung)
+                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
             Catch ex As Exception
                 CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try

@@ -178,7 +178,7 @@ Partial Public Class UserGestellsystemAuslastung
                 If ProjektVerwaltung.AktuellesProjekt IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung > 1 Then
                     CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
                 Else
-                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Einstellungen.StandardNeigung)
+                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch ex As Exception
                 CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("30")
