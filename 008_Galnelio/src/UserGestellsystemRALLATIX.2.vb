@@ -170,7 +170,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
 
         ' The clamp list depends on the project's PV module, so it is refilled before matching.
-        initKlemmsystem(Parent.PVModul)
+        initKlemmen(Parent.PVModul)
 
         If gs.Klemmsystem IsNot Nothing Then
 

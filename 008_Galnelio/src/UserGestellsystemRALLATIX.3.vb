@@ -122,7 +122,7 @@ Partial Public Class UserGestellsystemRALLATIX
         'Einträge der Schienen entsprechende anpassen
         For Each schiene As RALLATIX.Typ.Schienentyp In ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp()
             'Basisprofile aufnehmen
-            If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Basisprofil) Then
+            If schiene.Arten.Contains(Galnelio.Typ.Profilart.Basisprofil) Then
                 ' Base profiles are listed for every mounting variant. Only the main rail list
                 ' depends on the variant.
                 CmbBasisprofil.Items.Add(schiene)
@@ -131,11 +131,11 @@ Partial Public Class UserGestellsystemRALLATIX
             ' The insertion variant offers insertion profiles, and all other variants offer module
             ' carrier profiles.
             If CType(DiGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
-                If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Einlegeprofil) Then
+                If schiene.Arten.Contains(Galnelio.Typ.Profilart.Einlegeprofil) Then
                     CmbSchiene.Items.Add(schiene)
                 End If
             Else
-                If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Modultraegerprofil) Then
+                If schiene.Arten.Contains(Galnelio.Typ.Profilart.Modultraegerprofil) Then
                     CmbSchiene.Items.Add(schiene)
                 End If
             End If
