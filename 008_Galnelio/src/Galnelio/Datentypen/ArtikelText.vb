@@ -12,7 +12,7 @@ Namespace Galnelio.Datentypen
     Public Class ArtikelText
         Implements IArtikelText
 
-        Public Property Beschreibung_de_DE As String = String.Empty
+        Public Property Beschreibung_de_DE As String = String.Empty Implements IArtikelText.Beschreibung_de_DE
         Public Property Beschreibung_en_GB As String = String.Empty
         Public Property Beschreibung_es_ES As String = String.Empty
         Public Property Beschreibung_fr_FR As String = String.Empty

@@ -8,6 +8,8 @@ Namespace Galnelio.Interface.Artikel
 
         Property Bezeichnung As String
 
+        Property Beschreibung_de_DE As String
+
         Function getArtikelText() As String
 
     End Interface
