@@ -24,7 +24,7 @@ Namespace LANDANEX.Artikel
 
 #Region "ITraeger"
 
-        Public Function getTraegerprofillName() As String Implements PVscout.Interfaces.ITraeger.getTraegerprofillName
+        Public Function getTraegerprofillName() As String Implements PVscout.Interfaces.ITraegerprofil.getTraegerprofillName
             Return Me.getBeschreibung1
         End Function
 
