@@ -278,7 +278,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
             Case "schienentyp"
 
                 ' Type
-                Dim schienentypName As String = p_reader.GetAttribute(Renvotro.Properties.Resources.xml_Type)
+                Dim schienentypName As String = p_reader.GetAttribute("Type")
                 ' WriteXml stores the assembly-qualified name, so the type can be resolved from
                 ' any loaded assembly. An unresolvable name gives Nothing, which fails the check
                 ' below and throws.
@@ -328,7 +328,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
             writer.WriteStartElement("schienentyp")
 
             ' Schienentyp -> Type
-            writer.WriteAttributeString(Renvotro.Properties.Resources.xml_Type, Schienentyp.GetType.AssemblyQualifiedName)
+            writer.WriteAttributeString("Type", Schienentyp.GetType.AssemblyQualifiedName)
 
             ' Schienentyp
             Schienentyp.WriteXml(writer)
