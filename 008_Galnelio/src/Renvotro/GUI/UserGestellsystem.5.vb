@@ -16,7 +16,7 @@ Partial Class UserGestellsystem
     ''' </summary>
     Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
 
-        Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = PVScout.ApplicationData.GetInstance.DachzeichnungAktuell
+        Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
 
         'Systemabhängige Elemente zunächst ausblenden
         Me.panelBemassungEinstellung.Visible = False
@@ -170,7 +170,7 @@ Partial Class UserGestellsystem
     ''' </summary>
     Private Sub setHolzSchraubenSichtbarUndOderAktiv()
 
-        Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = PVScout.ApplicationData.GetInstance.DachzeichnungAktuell
+        Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
 
         Dim curEindeckung As Galnelio.Typ.Dacheindeckung = CType(datenDachzeichnung.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
 

@@ -84,5 +84,8 @@ Partial Class UserGestellsystem
     Friend WithEvents chbx_BallastKeinKies As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chbx_durchFM_EinflüsseBerechnen As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chbx_K_Gestell As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents rdoAufstaenderung As New System.Windows.Forms.RadioButton
+    Friend WithEvents rdoOstWest As New System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSued As New System.Windows.Forms.RadioButton
 End Class
 End Namespace
