@@ -80,7 +80,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             If Me.cb_Klemmsystem.SelectedIndex <> -1 Then
                 ' PV-Modul Typ ist RAHMENLOS
-                If l_PVModul.Verlegesystem = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
+                If l_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
                     ' Print setup applies only to the clamp system matching the module frame.
                     ' Frameless modules need LAMINAT_ALUMINIUM_ELOXIERT, framed modules need
                     ' ALUMINIUM_ELOXIERT.

@@ -8,7 +8,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Sub initSchienen()
         ' Zeige mögliche oder bereits zugeordnete Trägerschienen an
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
-        datenDachzeichnung = g_projekt.AktiverBauabschnitt.Dachzeichnung.AktiveDachzeichnung.Daten()
+        datenDachzeichnung = ModPVscout.getAktuellesDach()
         comboSchienen.Items.Clear()
         comboSchienen.Enabled = True
         grpSchienen.Enabled = True
@@ -77,7 +77,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Function getSpannweiteSchienenTyp(ByVal p_schienenTyp As IXRATEC.Typ.Schienentyp)
         ' Dachebene die über bleibende oder wegnehmen von Schienen entscheiden
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
-        datenDachzeichnung = g_projekt.AktiverBauabschnitt.Dachzeichnung.AktiveDachzeichnung.Daten()
+        datenDachzeichnung = ModPVscout.getAktuellesDach()
 
         ' Standort auf Bereich prüfen um Schneelast und Winddruck zu prüfen (zu niedrig lastklasse)
         ' Windlast und Schnelast aus Standort holen, ggf. später aus Ballast holen
