@@ -76,13 +76,13 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     Dim Dachneigung As Decimal = CDec(DatenDachzeichnung.Dachneigung)
 
     Dim bVerblechung As Boolean = Me.cbVerblechung.Checked
-    ' SelectedIndex is cast straight to the enum, so the combo items must stay in the same order
-    ' as the enum values. With no selection the index is -1, which matches no named member.
-    Dim eTraufschuerze As Welvotia.Typ.Traufschuerze = CType(Me.comboTraufschuerze.SelectedIndex, Welvotia.Typ.Traufschuerze)
+    ' The combos hold the types' own items (getItems), so the selected item is the value. With no
+    ' selection it is Nothing.
+    Dim eTraufschuerze As Welvotia.Typ.Traufschuerze = CType(Me.comboTraufschuerze.SelectedItem, Welvotia.Typ.Traufschuerze)
     Dim bDoppelteTraufschuerze As Boolean = Me.cbTraufschuerzeDoppelt.Checked
-    Dim eZuschnitt As Welvotia.Typ.TraufSchuerzeZuschnitt = CType(Me.comboTraufschuerzeZuschnitt.SelectedIndex, Welvotia.Typ.TraufSchuerzeZuschnitt)
+    Dim eZuschnitt As Welvotia.Typ.TraufSchuerzeZuschnitt = CType(Me.comboTraufschuerzeZuschnitt.SelectedItem, Welvotia.Typ.TraufSchuerzeZuschnitt)
     Dim iZiegelhoehe As Integer = Me.tbZiegelhoehe.getValueAsInteger(0)
-    Dim eGarlerenObflaeche As Welvotia.Typ.GarlerenOberflaeche = CType(Me.comboOberflaecheGarleren.SelectedIndex, Welvotia.Typ.GarlerenOberflaeche)
+    Dim eGarlerenObflaeche As Welvotia.Typ.GarlerenOberflaeche = CType(Me.comboOberflaecheGarleren.SelectedItem, Welvotia.Typ.GarlerenOberflaeche)
     ' The glass thickness always stays at 3.2 mm and is not read from the screen.
     Dim eGlassdicke As Welvotia.Typ.Glasdicke = Welvotia.Typ.Glasdicke.GLASDICKE3_2MM
     Dim bAnzahlModulbuegel As Boolean = Me.cbAnzahlModulbuegel.Checked

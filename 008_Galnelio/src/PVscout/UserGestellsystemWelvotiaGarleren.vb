@@ -165,7 +165,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
         ' Clearing first keeps repeated init calls from adding duplicate entries.
         coTraufschuerze.Items.Clear()
 
-        For Each p_Traufschuerze As Welvotia.Typ.Traufschuerze In Welvotia.Typ.GetTraufschuerzen()
+        For Each p_Traufschuerze As Welvotia.Typ.Traufschuerze In Welvotia.Typ.Traufschuerze.getItems()
 
             coTraufschuerze.Items.Add(p_Traufschuerze)
 
@@ -177,7 +177,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
         coTraufSchuerzenZuschnitten.Items.Clear()
 
-        For Each p_Ueberholzung As Welvotia.Typ.TraufSchuerzeZuschnitt In Welvotia.Typ.GetTraufSchuerzeZuschnitte()
+        For Each p_Ueberholzung As Welvotia.Typ.TraufSchuerzeZuschnitt In Welvotia.Typ.TraufSchuerzeZuschnitt.getItems()
 
             coTraufSchuerzenZuschnitten.Items.Add(p_Ueberholzung)
 
@@ -189,7 +189,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
         cbOberflaeche.Items.Clear()
 
-        For Each p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche In Welvotia.Typ.GetGarlerenOberflaechen()
+        For Each p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche In Welvotia.Typ.GarlerenOberflaeche.getItems()
 
             cbOberflaeche.Items.Add(p_Oberflaeche)
 
