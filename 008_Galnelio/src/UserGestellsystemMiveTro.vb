@@ -98,7 +98,7 @@ Partial Public Class UserGestellsystemMiveTro
             l_SonderbefestigungUndZiegelEntfernen = Me.chkSonderbefestigung.Checked
             ' Items that are not GestellBelegung are ignored, so occupancy stays 1.
             If Me.cbGestellBelegung.SelectedItem IsNot Nothing AndAlso TypeOf Me.cbGestellBelegung.SelectedItem Is GestellBelegung Then
-                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).ID
+                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).getValue()
             End If
         ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.gbAufstaenderung.Enabled Then
             l_Ausrichtung = CInt(Me.Parent.nudAusrichtung.Value)
@@ -225,7 +225,7 @@ Partial Public Class UserGestellsystemMiveTro
 
     Private Sub initGestellbelegung()
         Me.cbGestellBelegung.ResetText()
-        For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegungen(3), GestellBelegung())
+        For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegung(3), GestellBelegung())
             Me.cbGestellBelegung.Items.Add(l_GestellBelegung)
         Next
         If Me.cbGestellBelegung.Items.Count <= 0 Then Return
