@@ -128,8 +128,8 @@ Partial Public Class UserGestellsystem
                     GelVerfeinerung = DirectCast(Me.ComboBoxGelaendekategorieVerfeinerung.SelectedItem, Galnelio.Standort.Typ.GelaendekategorieVerfeinerung)
                 End If
 
-                If Me.KlemmTypComboboxFlachdach.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.KlemmTypComboboxFlachdach.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
             End If
 
@@ -178,8 +178,8 @@ Partial Public Class UserGestellsystem
                     SchienenArtWo = DirectCast(Me.ComboBoxTraegerprofilGt.SelectedItem, Zenlalio.Typ.Schienentyp)
                 End If
 
-                If Me.KlemmTypCombobox.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.KlemmTypCombobox.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
 
                 If Me.ComboBoxStaenderabstand.SelectedIndex <> -1 Then
