@@ -28,8 +28,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             g.Gestellsystemnummer = Me.GestellsystemListe.SelectedIndex + 1
         End If
 
-        If Me.DachbefestigungLv.SelectedItems.Count > 0 Then
-            g.Dachhaken = CType(Me.DachbefestigungLv.SelectedItems(0).Tag, Galnelio.[Interface].Statik.IDachbefestigung)
+        If Me.lvAuslastungBFM.SelectedItems.Count > 0 Then
+            g.Dachhaken = CType(Me.lvAuslastungBFM.SelectedItems(0).Tag, Galnelio.[Interface].Statik.IDachbefestigung)
         End If
 
         If m_zeigeSchienenLangenAuswahl = True Then

@@ -53,7 +53,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         If CType(Me.cbGestellsystem.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.CALNOVIA_SINGLEFIX) Then
             Me.lvTraegerprofile.Enabled = True
             Me.lbProfilArt.Enabled = True
-            Me.traegerprofileEinlesen(Me.lvTraegerprofile, p_gewaehltesBfm)
+            Me.initSchienen(Me.lvTraegerprofile, p_gewaehltesBfm)
 
             If SystemIstCalnoviaSingleFixVertikal(p_gewaehltesBfm) Then
                 If p_gewaehltesBfm.Artikelnummer = Artikelnummern.SingleFixVSolo Then

@@ -164,7 +164,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         ' The layouts are filled before the saved layout is searched for, so the search runs
         ' against the current list.
-        Me.GestellBelegungenFuellen()
+        Me.initGestellbelegung()
 
         '### Gestellbelegung auswählen ###
         If Gestellsystem.GestellBelegung IsNot Nothing Then
