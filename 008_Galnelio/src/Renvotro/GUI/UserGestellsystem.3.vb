@@ -89,7 +89,7 @@ Namespace Renvotro.GUI
 
                 '-----------------------------------------------------------------------
                 'Trapezblech: Stockschraube übernehmen
-                If Galnelio.Konverter.getEindeckungAlsEnum(dataDachzeichnung) = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
+                If CType(dataDachzeichnung.Dacheindeckung, Galnelio.Typ.Dacheindeckung) = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
                     ' Only an actual Schraube is taken, and only on trapezoidal sheet roofs. Any
                     ' other roof covering passes Nothing as the screw.
                     If comboHolzschraube.SelectedIndex <> -1 AndAlso TypeOf comboHolzschraube.SelectedItem Is Renvotro.Artikel.Schraube Then
