@@ -70,7 +70,7 @@ Partial Public Class UserGestellsystemCalnovia
             End If
 
             If Me.cmbBefestigungsmittel.SelectedIndex <> -1 Then
-                l_IGestell.Befestigungsmittel = CType(Me.cmbBefestigungsmittel.Value, Calnovia.Typ.Befestigungsmittel)
+                l_IGestell.CalnoviaDacheindeckung = CType(Me.cmbBefestigungsmittel.Value, Calnovia.Typ.Befestigungsmittel)
             End If
 
             If Me.cmbHakenVariante.SelectedIndex <> -1 Then

@@ -136,20 +136,20 @@ Partial Class UserGestellsystemCalnovia
             ' trapezoidal sheet, and the choice is hidden.
             If p_VorGewaehlteDacheineckung IsNot Nothing Then
 
-                CalnoviaGestell.DefaultBefestigungsmittel = Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH
+                CalnoviaGestell.CalnoviaDacheindeckung = Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH
                 Me.cBox_Befestigungsmittel.Visible = False
 
             Else
                 Me.cBox_Befestigungsmittel.Visible = True
             End If
 
-            If Not CalnoviaGestell.DefaultBefestigungsmittel Is Nothing Then
+            If Not CalnoviaGestell.CalnoviaDacheindeckung Is Nothing Then
                 If Me.cBox_Befestigungsmittel.Items.Count > 0 Then
                     Dim i As Integer = 0
 
                     ' Fasteners are matched by their Bezeichnung, not by object identity.
                     For Each Typ As Calnovia.Typ.Befestigungsmittel In Me.cBox_Befestigungsmittel.Items
-                        If Typ.Bezeichnung = CalnoviaGestell.DefaultBefestigungsmittel.Bezeichnung Then
+                        If Typ.Bezeichnung = CalnoviaGestell.CalnoviaDacheindeckung.Bezeichnung Then
                             Me.cBox_Befestigungsmittel.SelectedIndex = i
                             Exit For
                         End If
@@ -168,7 +168,7 @@ Partial Class UserGestellsystemCalnovia
 
             ' With no default hook, the first entry without an article number is chosen, but only
             ' when nothing is selected yet.
-            If CalnoviaGestell.DefaultDachbefestigung Is Nothing Then
+            If CalnoviaGestell.Dachhaken Is Nothing Then
                 If Me.cBox_GestellDachhaken.SelectedIndex = -1 AndAlso Me.cBox_GestellDachhaken.Items.Count > 0 Then
                     Dim i As Integer = 0
 
@@ -186,7 +186,7 @@ Partial Class UserGestellsystemCalnovia
                     Dim i As Integer = 0
                     While i <= Me.cBox_GestellDachhaken.Items.Count - 1
 
-                        If CalnoviaGestell.DefaultDachbefestigung.Equals(CType(Me.cBox_GestellDachhaken.Items(i), Galnelio.[Interface].Statik.IDachbefestigung)) = True Then
+                        If CalnoviaGestell.Dachhaken.Equals(CType(Me.cBox_GestellDachhaken.Items(i), Galnelio.[Interface].Statik.IDachbefestigung)) = True Then
 
                             Me.cBox_GestellDachhaken.SelectedIndex = i
                             Exit While
@@ -249,7 +249,7 @@ Partial Class UserGestellsystemCalnovia
 
             'Klemmen
             'Default dort wo was ist
-            If CalnoviaGestell.DefaultModulklemmen Is Nothing Then
+            If CalnoviaGestell.Klemmsystem Is Nothing Then
                 ' Clamps follow the same rule: the stored default if found, otherwise the first
                 ' entry.
                 If Me.cBox_Modulklemmen.SelectedIndex = -1 AndAlso Not Me.cBox_Modulklemmen.Items.Count = 0 Then
@@ -259,7 +259,7 @@ Partial Class UserGestellsystemCalnovia
                 If Me.cBox_Modulklemmen.Items.Count > 0 Then
                     Dim i As Integer = 0
                     While i <= Me.cBox_Modulklemmen.Items.Count - 1
-                        If CType(Me.cBox_Modulklemmen.Items(i), Calnovia.Typ.Klemmsystem).Equals(CalnoviaGestell.DefaultModulklemmen) Then
+                        If CType(Me.cBox_Modulklemmen.Items(i), Calnovia.Typ.Klemmsystem).Equals(CalnoviaGestell.Klemmsystem) Then
                             Me.cBox_Modulklemmen.SelectedIndex = i
                             Exit While
                         End If
