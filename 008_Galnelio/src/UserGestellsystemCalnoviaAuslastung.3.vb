@@ -19,7 +19,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         Dim g As PVscout.BaseGestellsystem.Calnovia = New PVscout.BaseGestellsystem.Calnovia(Me.Parent.PVModul)
 
         If Me.HakenVarianteComboAufdach.SelectedIndex <> -1 Then
-            g.Klemmhaken = CType(Me.HakenVarianteComboAufdach.SelectedItem, Calnovia.Artikel.Haken.Variante)
+            g.HakenVariante = CType(Me.HakenVarianteComboAufdach.SelectedItem, Calnovia.Artikel.Haken.Variante)
         End If
 
         If Me.GestellsystemListe.SelectedIndex <> -1 Then
