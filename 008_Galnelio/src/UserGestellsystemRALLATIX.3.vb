@@ -122,7 +122,7 @@ Partial Public Class UserGestellsystemRALLATIX
         'Einträge der Schienen entsprechende anpassen
         For Each schiene As RALLATIX.Typ.Schienentyp In ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp()
             'Basisprofile aufnehmen
-            If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Basisprofil) Then
+            If schiene.Arten.Contains(Galnelio.Typ.Profilart.Basisprofil) Then
                 ' Base profiles are listed for every mounting variant. Only the main rail list
                 ' depends on the variant.
                 CmbBasisprofil.Items.Add(schiene)
@@ -131,11 +131,11 @@ Partial Public Class UserGestellsystemRALLATIX
             ' The insertion variant offers insertion profiles, and all other variants offer module
             ' carrier profiles.
             If CType(DiGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
-                If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Einlegeprofil) Then
+                If schiene.Arten.Contains(Galnelio.Typ.Profilart.Einlegeprofil) Then
                     CmbSchiene.Items.Add(schiene)
                 End If
             Else
-                If schiene.Arten.Contains(RALLATIX.Typ.Profilart.Modultraegerprofil) Then
+                If schiene.Arten.Contains(Galnelio.Typ.Profilart.Modultraegerprofil) Then
                     CmbSchiene.Items.Add(schiene)
                 End If
             End If
@@ -200,22 +200,22 @@ Partial Public Class UserGestellsystemRALLATIX
         ' A missing module, or an unknown or unset frame, gets every clamp system. Both this
         ' branch and the framed branch return before the restore below, so those lists start with
         ' no selection.
-        If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.EigenschaftModulRahmenProfil OrElse p_PVModul.EigenschaftModulRahmenProfil = Nothing Then
+        If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen OrElse p_PVModul.ModulRahmen = Nothing Then
             ' ohne Rahmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getAlle()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsysteme()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
-        ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.EigenschaftModulRahmenProfil Then
+        ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen Then
             ' mit Rahmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmen()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmen()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
             Return
-        ElseIf p_PVModul.EigenschaftModulRahmenProfil = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.EigenschaftModulRahmenProfil.ToString() = "" Then
+        ElseIf p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.ModulRahmen.ToString() = "" Then
             ' rahmenlos
             'modulspezifische Auswahl von Zubehör, hier rahmenlose Klemmen
-            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getFuerRahmenlos()
+            For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
                 CmbKlemmsystem.Items.Add(klemme)
             Next
         End If

@@ -81,5 +81,11 @@ Partial Class UserGestellsystem
     Friend WithEvents tbValue7 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbValue8 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbValue9 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents chbx_BallastKeinKies As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chbx_durchFM_EinflüsseBerechnen As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chbx_K_Gestell As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents rdoAufstaenderung As New System.Windows.Forms.RadioButton
+    Friend WithEvents rdoOstWest As New System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSued As New System.Windows.Forms.RadioButton
 End Class
 End Namespace
