@@ -72,7 +72,7 @@ Partial Public Class UserModulfeld
             ' catches it.
             myRoofElement = CType(CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement, RoofElemente)
 
-            myRoofElement.AddModulfeldInRowColAbPunkt(myX + myRoofElement.Origin_cm.X,
+            myRoofElement.AddModulAb(myX + myRoofElement.Origin_cm.X,
                                                       myRoofElement.Origin_cm.Y - myY,
                                                       CInt(anzahlModule),
                                                       CInt(anzahlReihen),
@@ -80,7 +80,7 @@ Partial Public Class UserModulfeld
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), CType(cbStartPosition.SelectedItem, StartPosition), -1, False)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachDimension(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), CType(cbStartPosition.SelectedItem, StartPosition), -1, False)
 
         Else
 
@@ -88,16 +88,16 @@ Partial Public Class UserModulfeld
             ' for no selection, adds nothing, yet the refresh below still runs.
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSOBEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachDimension(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSOBEN, -1, False)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSUNTEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachDimension(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.LINKSUNTEN, -1, False)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSOBEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachDimension(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSOBEN, -1, False)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldInRowCol(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSUNTEN, -1, False)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachDimension(reihenAnzahlGerade, CInt(anzahlModule), CInt(anzahlReihen), StartPosition.RECHTSUNTEN, -1, False)
             End Select
 
         End If
@@ -146,22 +146,22 @@ Partial Public Class UserModulfeld
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, CType(cbStartPosition.SelectedItem, StartPosition), -1)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulVoll(reihenAnzahlGerade, CType(cbStartPosition.SelectedItem, StartPosition), -1)
 
         Else
 
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulVoll(reihenAnzahlGerade, StartPosition.LINKSOBEN, -1)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.LINKSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulVoll(reihenAnzahlGerade, StartPosition.LINKSUNTEN, -1)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulVoll(reihenAnzahlGerade, StartPosition.RECHTSOBEN, -1)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldVoll(reihenAnzahlGerade, StartPosition.RECHTSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulVoll(reihenAnzahlGerade, StartPosition.RECHTSUNTEN, -1)
             End Select
 
         End If
@@ -268,22 +268,22 @@ Partial Public Class UserModulfeld
 
         ElseIf TypeOf cbStartPosition.SelectedItem Is StartPosition Then
 
-            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, CType(cbStartPosition.SelectedItem, StartPosition), -1)
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachAnzahl(reihenAnzahlGerade, anzahlModule, CType(cbStartPosition.SelectedItem, StartPosition), -1)
 
         Else
 
             Select Case cbStartPosition.SelectedIndex
                 Case 0
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSOBEN, -1)
 
                 Case 1
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.LINKSUNTEN, -1)
 
                 Case 2
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSOBEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSOBEN, -1)
 
                 Case 3
-                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulfeldAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSUNTEN, -1)
+                    CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.AktivesElement.AddModulNachAnzahl(reihenAnzahlGerade, anzahlModule, StartPosition.RECHTSUNTEN, -1)
             End Select
 
         End If

@@ -1,0 +1,14 @@
+Namespace GUI.PVGenerator
+Partial Public Class UserDachZeichnung
+
+    ''' <summary>
+    ''' Die Dachzeichnungs-Seite des Hauptfensters: der Designer legt das Dach an, init_roof
+    ''' richtet es für das Hauptfenster ein.
+    ''' </summary>
+    Public Sub New(ByVal p_frmMain As FrmMain)
+        InitializeComponent()
+        init_roof(p_frmMain)
+    End Sub
+
+End Class
+End Namespace
