@@ -40,4 +40,19 @@ Partial Public Class UserGeneratorDaten
         Return getSprachtext(p_TextKey)
     End Function
 
+    ''' <summary>
+    ''' Zeigt die Eingabe der Dachneigung (numNeigung) oder blendet sie aus: das Flachdach hat
+    ''' keine, die geneigten Dacharten zeigen sie.
+    ''' </summary>
+    Private Sub zeigeNeigungsEingabe(ByVal p_Anzeigen As Boolean)
+        Me.numNeigung.Visible = p_Anzeigen
+    End Sub
+
+    ''' <summary>Das Fenster, in dem die Ansicht liegt (das Hauptfenster).</summary>
+    Private ReadOnly Property HauptFrame As System.Windows.Forms.Form
+        Get
+            Return Me.ParentForm
+        End Get
+    End Property
+
 End Class

@@ -9,5 +9,33 @@ Partial Public Class UserPVSpeicherFilter
         Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
     End Sub
 
+    ''' <summary>
+    ''' Die Spalten der Herstellerliste: jeder Name ist der Text seines Spaltenkopfes und der
+    ''' Schlüssel, unter dem die Liste die eingebetteten Steuerelemente der Spalte führt
+    ''' (AUSWAHL_ und Zeilennummer).
+    ''' </summary>
+    Private Const DEFAULT_ As String = "DEFAULT_"
+    Private Const AUSWAHL_ As String = "AUSWAHL_"
+    Private Const MODELL_ As String = "MODELL_"
+    Private Const HYBRID_ As String = "HYBRID_"
+    Private Const ENERGIE_ As String = "ENERGIE_"
+    Private Const LADEUNGSREGELER_ As String = "LADEUNGSREGELER_"
+    Private Const KOMMUNIKATION_ As String = "KOMMUNIKATION_"
+    Private Const SICHERHEIT_ As String = "SICHERHEIT_"
+    Private Const HERSTELLER_ As String = "HERSTELLER_"
+    Private Const VISUALISIERUNG_ As String = "VISUALISIERUNG_"
+    Private Const RADIOBUTTON_ As String = "RADIOBUTTON_"
+
+    ''' <summary>True, solange der Speicherfilter der aktive Navigationsschritt ist (setAktiv bis setDeaktiv).</summary>
+    Private istAktiv As Boolean
+
+    ''' <summary>
+    ''' Gibt die Auslegung des Speichers frei oder sperrt sie: die Schaltfläche, die die
+    ''' Akkuberechnung startet.
+    ''' </summary>
+    Private Sub setAuslegungMoeglich(ByVal p_Moeglich As Boolean)
+        Me.btn_AkkuBerechnen.Enabled = p_Moeglich
+    End Sub
+
 End Class
 End Namespace
