@@ -113,13 +113,13 @@ Partial Public Class UserDachZeichnung
                     getFromMainFrame.entferneWarning(v_warnmessageNeigung)
                 End If
 
-                If ModuldickeZugelassen(p_dz) Then
+                If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen_Dicke(p_dz) Then
                     getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.moduldicke_msg)
                 Else
                     getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.moduldicke_msg)
                 End If
 
-                If ModulabmessungenZugelassen(p_dz) Then
+                If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen_Abmessung(p_dz) Then
                     getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.modulabmessungen_msg)
                 Else
                     getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.modulabmessungen_msg)
@@ -176,7 +176,7 @@ Partial Public Class UserDachZeichnung
         End If
 
         ' This runs outside both branches, so the frame warning is updated for every system.
-        If ModulrahmenZugelassen(p_dz) Then
+        If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen(p_dz) Then
             getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.modulrahmen_msg)
         Else
             getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.modulrahmen_msg)

@@ -10,5 +10,15 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die Daten der Dachzeichnung, unter dem Namen, mit dem die Dachobjekt- und Statikteile der
+    ''' Ansicht sie lesen (DatenDachzeichnung).
+    ''' </summary>
+    Private ReadOnly Property PDatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return Me.DatenDachzeichnung
+        End Get
+    End Property
+
 End Class
 End Namespace

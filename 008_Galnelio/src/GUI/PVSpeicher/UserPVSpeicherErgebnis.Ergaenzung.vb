@@ -14,5 +14,21 @@ Partial Public Class UserPVSpeicherErgebnis
         Return p_Anteil.ToString("P1")
     End Function
 
+    ''' <summary>
+    ''' True, wenn die Verschaltung einen Speicher anschließt: dann hat sie einen Y-Stecker, den
+    ''' doPaintVerschaltung mitzeichnet.
+    ''' </summary>
+    Private Function IsAccuVerschaltung(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung) As Boolean
+        Return p_Verschaltung IsNot Nothing AndAlso p_Verschaltung.YStecker IsNot Nothing
+    End Function
+
+    ''' <summary>
+    ''' Zeigt die gesetzte Kombinationsliste: zeichnet Verschaltungen und Ergebniswerte der
+    ''' Kombination an m_index neu (zeichneDieGeschriebenenWerte).
+    ''' </summary>
+    Private Sub UpdateGui()
+        Me.zeichneDieGeschriebenenWerte()
+    End Sub
+
 End Class
 End Namespace

@@ -37,5 +37,18 @@ Partial Public Class UserPVSpeicherFilter
         Me.btn_AkkuBerechnen.Enabled = p_Moeglich
     End Sub
 
+    ''' <summary>Der Hauptrahmen des Programmfensters, in dem die Speicherseiten liegen.</summary>
+    Private Function getMainFrame() As Galnelio.Controls.Navigation.UserMainFrame
+        Return Global.ModPVscout.g_dlgMain.MainFrame
+    End Function
+
+    ''' <summary>
+    ''' Zeigt, ob die Speicherberechnung läuft: solange sie läuft, steht über p_Control der
+    ''' Wartecursor.
+    ''' </summary>
+    Private Sub ladezustand(ByVal p_Control As System.Windows.Forms.Control, ByVal p_Laedt As Boolean)
+        p_Control.UseWaitCursor = p_Laedt
+    End Sub
+
 End Class
 End Namespace
