@@ -180,7 +180,7 @@ Partial Public Class UserPVSpeicherPraesentation
         m_Erzeugunglastgang.Berechne()
 
         myKombination = CType(ModPVscout.g_projekt.m_Kombinationen(0), Galnelio.Auslegung.Kombination.Data)
-        m_spezErtragHaeufigkeiten = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(myKombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbregelungsfaktor()))
+        m_spezErtragHaeufigkeiten = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(myKombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
 
         ' Storage is only simulated when a load profile has been set.
         If m_Lastgang IsNot Nothing Then
