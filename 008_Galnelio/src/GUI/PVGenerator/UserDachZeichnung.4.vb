@@ -136,7 +136,7 @@ Partial Public Class UserDachZeichnung
     End Sub
 
     Public Sub AktiviereAnsichtGestellsystemEbene(ByVal sender As Object, ByVal e As EventArgs)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.Gestellebene)
+        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.GestellsystemEbene)
     End Sub
 
     Public Sub AktiviereAnsichtSeitenAnsicht(ByVal sender As Object, ByVal e As EventArgs)
@@ -150,7 +150,7 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Public Sub StatikAnpassen()
         Me.frmDachzeichnung.Dachelemente.ProjektelementeNachVeraenderungAnpassen(False, True)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.Gestellebene)
+        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.GestellsystemEbene)
 
     End Sub
 

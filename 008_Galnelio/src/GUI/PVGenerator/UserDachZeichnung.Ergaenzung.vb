@@ -38,5 +38,10 @@ Partial Class UserDachZeichnung
         Return Me.Roof1
     End Function
 
+    ''' <summary>Der Text eines Schlüssels in der eingestellten Sprache (für die Meldungen der Ansicht).</summary>
+    Private Function S(ByVal p_TextKey As String) As String
+        Return Global.ModPVscout.getText(p_TextKey)
+    End Function
+
 End Class
 End Namespace

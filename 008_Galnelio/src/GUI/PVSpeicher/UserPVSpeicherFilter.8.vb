@@ -311,9 +311,9 @@ Partial Public Class UserPVSpeicherFilter
             ' The header shows the ticked-manufacturer count, e.g. three ticked rows give the
             ' localized "tHersteller" text followed by " :3".
             If (c <> 0) Then
-                lvHersteller.Columns(0).Text = Sprache.C("tHersteller") & " :" & c & ""
+                lvHersteller.Columns(0).Text = Sprache.getText("tHersteller") & " :" & c & ""
             Else
-                lvHersteller.Columns(0).Text = Sprache.C("tHersteller") & " :" & Sprache.C("") & ""
+                lvHersteller.Columns(0).Text = Sprache.getText("tHersteller") & " :" & Sprache.getText("") & ""
             End If
 
             ' Keeps the column 100 pixels narrower than the list.

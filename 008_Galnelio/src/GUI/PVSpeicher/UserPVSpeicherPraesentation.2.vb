@@ -166,7 +166,7 @@ Namespace GUI.PVSpeicher
             ' The slot's name is its index as text, which is the key initPictureSaveHandler uses
             ' to find it again.
             pictureSave.Name = "" & CStr(p_Index)
-            pictureSave.Set_Index(p_Index)
+            pictureSave.Index = p_Index
 
             pictureSave.Visible = True
             pictureSave.AutoSize = True
@@ -188,8 +188,8 @@ Namespace GUI.PVSpeicher
             For i = 0 To 9
                 ' Slots are addressed by position here, so the first ten controls in the panel
                 ' must be the slots in index order.
-                DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).setPicture(Nothing)
-                DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).setNoPicture()
+                DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).SavePicture(Nothing)
+                DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).RemoveBeschreibung()
             Next
 
             If druckdatenEigeneSeiten IsNot Nothing Then
@@ -197,8 +197,8 @@ Namespace GUI.PVSpeicher
                     ' Text and picture share an index, so Bildertextliste must hold at least as
                     ' many entries as Bilderliste, and there can be no more pictures than slots.
                     For i = 0 To druckdatenEigeneSeiten.Bilderliste.Count - 1
-                        DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).setPicture(CType(druckdatenEigeneSeiten.Bilderliste.Item(i), Bitmap))
-                        DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).setBildtext(druckdatenEigeneSeiten.Bildertextliste.Item(i))
+                        DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).SavePicture(CType(druckdatenEigeneSeiten.Bilderliste.Item(i), Bitmap))
+                        DirectCast(Me.tlpPictureSave.Controls.Item(i), UserpartSavePictureMitVorschau).SaveBeschreibung(druckdatenEigeneSeiten.Bildertextliste.Item(i))
                     Next
                 End If
             End If

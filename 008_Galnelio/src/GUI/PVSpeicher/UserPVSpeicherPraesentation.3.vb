@@ -72,7 +72,7 @@ Partial Public Class UserPVSpeicherPraesentation
 
                 ' The sender's grandparent must be a UserpartSavePictureMitVorschau; any other
                 ' layout throws, and the exception is swallowed below.
-                DirectCast(DirectCast(sender, Control).Parent.Parent, UserpartSavePictureMitVorschau).SetBitmap(pic)
+                DirectCast(DirectCast(sender, Control).Parent.Parent, UserpartSavePictureMitVorschau).SavePicture(pic)
             Catch ex As Exception
             End Try
 
@@ -106,8 +106,8 @@ Partial Public Class UserPVSpeicherPraesentation
 
         setColumnSeries(columnLayer, myIntervall)
 
-        lineLayer.Series.Add(getLastgangSeries(myIntervall))
-        lineLayer.Series.Add(getErzeugungSeries(myIntervall))
+        lineLayer.Series.Add(getVerbrauchData(myIntervall))
+        lineLayer.Series.Add(getErtragData(myIntervall))
 
         legende = New CompositeLegend()
         UltraChartSpeicher.CompositeChart.Legends.Clear()

@@ -11,5 +11,17 @@ Partial Public Class UserPVSpeicherPraesentation
         p_Reihe.DataBind(p_Tabelle, p_Wertespalte, p_Beschriftungsspalte)
     End Sub
 
+    ''' <summary>Der im Datumsfeld gewählte Tag, den die Tagesansicht zeigt.</summary>
+    Private m_Format_DateEnd As Date
+
+    ''' <summary>
+    ''' Zeigt die Diagramme neu: p_Jahresuebersicht True für das ganze Jahr, sonst für den im
+    ''' Datumsfeld gewählten Tag.
+    ''' </summary>
+    Private Sub ValueChangedLastgangTag(ByVal p_Jahresuebersicht As Boolean)
+        m_Format_DateEnd = Me.dtpLastgangTag.Value
+        UpdateLayers(p_Jahresuebersicht)
+    End Sub
+
 End Class
 End Namespace
