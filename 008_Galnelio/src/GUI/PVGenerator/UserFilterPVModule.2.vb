@@ -103,7 +103,7 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
 
         If benutzerModuleVorhanden Then
 
-            For Each db As Datenbank In Galnelio.PVGenerator.FilterPVModule.getDatenbanken
+            For Each db As Datenbank In Galnelio.Typ.Datenbank.getDatenbankTyp()
                 cmbDatenbank.Items.Add(db)
             Next
 
@@ -173,7 +173,7 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
                     ' With saving on, the stored filter under this control's Name is remembered,
                     ' but only while an entry in lstFilter is selected; otherwise m_LastFilter
                     ' keeps its previous value.
-                    m_LastFilter = CType(m_GespeicherteFilter.getFilterWert(Me.Name), Galnelio.PVGenerator.FilterPVModule)
+                    m_LastFilter = CType(m_GespeicherteFilter.getFilter(Me.Name), Galnelio.PVGenerator.FilterPVModule)
                 End If
             End If
         Else

@@ -89,9 +89,9 @@ Namespace GUI.PVGenerator
                     index = 0
                     ' Unlike frame and cells, the decision is selected even when its checkbox ends
                     ' up cleared.
-                    Me.chkEntscheidung.Checked = .UseEntscheidung
+                    Me.chkEntscheidung.Checked = .Aktuell
                     For Each aktEntscheidung As Galnelio.Typ.Entscheidung In Me.cboEntscheidung.Items
-                        If aktEntscheidung = .Entscheidung Then
+                        If aktEntscheidung = .Aktuell_Entscheidung Then
                             Me.cboEntscheidung.SelectedIndex = index
                             Exit For
                         End If
@@ -197,7 +197,7 @@ Namespace GUI.PVGenerator
             indexDatenbank = 0
             ' There is no Exit For here, so if several entries match, the last one stays selected.
             For Each aktDatenbank As Galnelio.Typ.Datenbank In Me.cboDatenbank.Items
-                If aktDatenbank = p_FilterPVModule.Datenbank Then
+                If aktDatenbank = p_FilterPVModule.NurEigenePVModule Then
                     Me.cboDatenbank.SelectedIndex = indexDatenbank
                 End If
                 indexDatenbank += 1

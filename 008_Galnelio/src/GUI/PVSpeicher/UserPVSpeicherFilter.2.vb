@@ -44,7 +44,7 @@ Partial Public Class UserPVSpeicherFilter
         Dim speicherEinblenden As Boolean
 
         Me.istAktiv = True
-        Me.comboDatenbank.DataSource = Me.getDatenbanken()
+        Me.comboDatenbank.DataSource = Galnelio.Typ.Datenbank.getDatenbankTyp()
         Me.initFilter()
         Me.ladePVSpeicher()
         Me.initHerstellerLV(Me.m_PVSpeicherListe)
