@@ -131,7 +131,7 @@ Partial Public Class FrmModulverteiler
         z_neuerAnzuschreibenderModulverteiler = New Artikel.Modulverteiler
         With z_neuerAnzuschreibenderModulverteiler
             z_neuerAnzuschreibenderModulverteiler.setBezeichnung(Me.txtBezeichnung.Text)
-            .setArtikeltext(New Datentypen.ArtikelText(Me.txtHerstellername.Text, Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty))
+            .setArtikeltext(New Galnelio.Datentypen.ArtikelText(Me.txtHerstellername.Text, Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty))
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))
             .setBreite(Me.txtWidth.getValueAsDouble(0))
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))

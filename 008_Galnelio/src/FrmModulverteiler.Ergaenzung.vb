@@ -8,4 +8,18 @@ Partial Public Class FrmModulverteiler
         Return CStr(p_Wert)
     End Function
 
+    ''' <summary>
+    ''' Hersteller und Typ aus dem Artikeltext eines eigenen Modulverteilers: getBenutzerModulverteiler
+    ''' legt den Hersteller als ersten, den Typ als zweiten Text an.
+    ''' </summary>
+    Private Shared Function Artikeltext_hersteller(ByVal p_Artikeltext As Galnelio.Datentypen.ArtikelText) As String
+        If p_Artikeltext Is Nothing Then Return String.Empty
+        Return p_Artikeltext.Beschreibung_de_DE
+    End Function
+
+    Private Shared Function Artikeltext_typ(ByVal p_Artikeltext As Galnelio.Datentypen.ArtikelText) As String
+        If p_Artikeltext Is Nothing Then Return String.Empty
+        Return p_Artikeltext.Beschreibung_en_GB
+    End Function
+
 End Class

@@ -20,5 +20,10 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    ''' <summary>Merkt im Projekt, dass es seit dem letzten Speichern geändert wurde (Module in der Zeichnung gesetzt oder entfernt).</summary>
+    Private Sub setzeProjektGeaendert()
+        Global.ModPVscout.g_projekt.Geaendert = True
+    End Sub
+
 End Class
 End Namespace
