@@ -20,7 +20,7 @@ Partial Class FrmPVSpeicher
                 .Add(speicher.ArtikelNr.ToString)
                 ' Capacity is stored in Wh and shown in kWh with two decimals in the current
                 ' culture, e.g. 12500 Wh gives "12.50".
-                .Add((speicher.KapazitaetWh / 1000).ToString("F2"))
+                .Add((speicher.Kapatzitaet_Wh / 1000).ToString("F2"))
             End With
 
             gesamtIndex += 1

@@ -60,7 +60,7 @@ Partial Public Class FrmPVSpeicher
 
                         Me.setStatus(Me.m_toString.Invoke(""))
                         Me.userRegisterkarten.SelectTab("")
-                        Me.setControl(Nothing)
+                        Me.schreibeWerte(Nothing)
 
                     End If
 
@@ -83,7 +83,7 @@ Partial Public Class FrmPVSpeicher
                     m_aktuelzuEditierendesPVSpeicher = Nothing
 
                     Me.userRegisterkarten.SelectTab("")
-                    Me.setControl(Nothing)
+                    Me.schreibeWerte(Nothing)
 
                 End If
 
@@ -107,7 +107,7 @@ Partial Public Class FrmPVSpeicher
 
         ' m_aktuelzuEditierendesPVSpeicher is not cleared here, so a later save still replaces
         ' that entry.
-        Me.setControl(Nothing)
+        Me.schreibeWerte(Nothing)
 
     End Sub
 
@@ -121,7 +121,7 @@ Partial Public Class FrmPVSpeicher
 
         ' Fields are loaded from the default first, then the manufacturer, type and module names
         ' are emptied, so only the technical values are taken over.
-        Me.setControl(Me.m_defaultPVspeicher)
+        Me.schreibeWerte(Me.m_defaultPVspeicher)
 
         Me.txtHersteller.Text = String.Empty
         Me.txtTypenbezeichnung.Text = String.Empty

@@ -131,9 +131,9 @@ Partial Public Class FrmPVSpeicher
     Private Sub initListViews()
 
 
-        Me.initlvListe()
-        Me.initlvListeCopy()
-        Me.initlvListeVorlage()
+        Me.initListViewOverview()
+        Me.initListViewCopy()
+        Me.initListViewImportExport()
 
     End Sub
 

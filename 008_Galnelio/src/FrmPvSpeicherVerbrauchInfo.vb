@@ -68,7 +68,7 @@ Public Class FrmPvSpeicherVerbrauchInfo
         If p_Kombination Is Nothing Then Exit Sub
         ' Any exception ends filling silently; labels written before it keep their new values.
         Try
-            Dim txt As String = p_Kombination.PVSpeicher.Typ
+            Dim txt As String = p_Kombination.PVSpeicher.Typbezeichnung
             ' Names over 30 characters are cut to their first 29.
             If txt.Length > 30 Then
                 txt = txt.Substring(0, 29)

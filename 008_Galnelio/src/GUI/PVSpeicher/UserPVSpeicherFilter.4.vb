@@ -78,7 +78,7 @@ Partial Public Class UserPVSpeicherFilter
             Next
 
             ' Storage products with zero capacity are never offered for selection.
-            m_PVSpeicherListe.RemoveAll(Function(p) p.getKapaztaet_Wh = 0)
+            m_PVSpeicherListe.RemoveAll(Function(p) p.Kapatzitaet_Wh = 0)
 
         End If
 
