@@ -59,7 +59,7 @@ Partial Public Class FrmPVSpeicher
                         RaiseEvent schreibeWechselrichterInMelvaTo(Me, Me.m_WechselrichterListMelvaTo)
 
                         Me.setStatus(Me.m_toString.Invoke(""))
-                        Me.userRegisterkarten.SelectTab("")
+                        Me.userRegisterkarten.aktiviereRegisterkarte("")
                         Me.schreibeWerte(Nothing)
 
                     End If
@@ -82,7 +82,7 @@ Partial Public Class FrmPVSpeicher
                     ' Cleared so the next save is treated as a new entry again.
                     m_aktuelzuEditierendesPVSpeicher = Nothing
 
-                    Me.userRegisterkarten.SelectTab("")
+                    Me.userRegisterkarten.aktiviereRegisterkarte("")
                     Me.schreibeWerte(Nothing)
 
                 End If
@@ -142,7 +142,7 @@ Partial Public Class FrmPVSpeicher
     Public Sub StarteSuche(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The search runs over the MelvaTo catalogue list, not the user list. Entries are converted
         ' to Artikel for the generic search and back again for the list view.
-        Dim ergebnis As List(Of Galnelio.Artikel.Artikel) = DirectCast(Me.checkSearch, UserpartArtikelsuche).Suche(Me.m_PVSpeicherListMelvaTo.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModPVscout.ConvertPVSpeicherToArtikel))
+        Dim ergebnis As List(Of Galnelio.Artikel.Artikel) = DirectCast(Me.upSuche, UserpartArtikelsuche).Suche(Me.m_PVSpeicherListMelvaTo.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModPVscout.ConvertPVSpeicherToArtikel))
         Me.fillListViewCopy(ergebnis.ConvertAll(Of Galnelio.Artikel.PvSpeicher)(AddressOf ModPVscout.ConvertArtikelToPVSpeicher))
     End Sub
 
@@ -154,7 +154,7 @@ Partial Public Class FrmPVSpeicher
     ''' <remarks></remarks>
     Public Sub SucheKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Enter Then
-            Me.btSuchen_Click(Me, Nothing)
+            Me.StarteSuche(Me, Nothing)
         End If
     End Sub
 

@@ -125,8 +125,8 @@ Partial Public Class FrmPVSpeicher
 
     Private Sub initSuche()
         ' KeyUp fires once per released key, so the handler sees the text after the keystroke.
-        AddHandler Me.userSuche.tbSuche.KeyUp, AddressOf Me.SucheKeyUp
-        AddHandler Me.userSuche.buSuche.Click, AddressOf Me.StarteSuche
+        AddHandler Me.upSuche.tb_Suchobjekt.KeyUp, AddressOf Me.SucheKeyUp
+        AddHandler Me.upSuche.btnStartSuche.Click, AddressOf Me.StarteSuche
     End Sub
     Private Sub initListViews()
 

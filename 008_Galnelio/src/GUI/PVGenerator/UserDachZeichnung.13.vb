@@ -70,7 +70,7 @@ Partial Public Class UserDachZeichnung
             ' Each value is rounded before it is added, so the totals are sums of whole numbers.
             ' For example, two loads of 12.4 add up to 24, not 25. Only positive side loads count,
             ' and modules without Auflast are skipped.
-            For Each v_modul In CType(Me.Zeichnung.Elemente, RoofElemente).ListePVModule
+            For Each v_modul In CType(Me.Zeichnung.RoofElemente, RoofElemente).ListePVModule
                 If Not v_modul.Auflast Is Nothing Then
                     v_summeFreiflaeche += Math.Round(v_modul.Auflast.Freiflaeche)
                     If v_modul.Auflast.AuflastOben > 0 Then
