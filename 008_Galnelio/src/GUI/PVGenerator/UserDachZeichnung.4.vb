@@ -116,7 +116,7 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Public Sub einSchrittZurueck(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Runs the same handler as the toolbar button, so menu and toolbar undo follow one path.
-        Me.tsbEinSchrittZurueck_Click(sender, e)
+        Me.verlaufEinschrittZurueck(sender, e)
     End Sub
 
     ''' <summary>
@@ -124,7 +124,7 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Public Sub einSchrittVor(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Runs the same handler as the toolbar button, so both ways of redoing behave alike.
-        Me.tsbEinSchrittVor_Click(sender, e)
+        Me.verlaufEinschrittVor(sender, e)
     End Sub
 
 #End Region

@@ -51,11 +51,11 @@ Partial Public Class UserDachZeichnung
             Dim verlaufSchrittZurueck As Verlauf = listDatenDachzeichnungVor(listDatenDachzeichnungVor.Count - 1)
             ' Snapshot the current roof data before ladeVerlauf overwrites it, so the state being
             ' left can be pushed onto the undo list.
-            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.DachDatenKopieren(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Call ladeVerlauf(verlaufSchrittZurueck)
 
             ' Maximal CMaxZurueckSchritte zulassen, danach den ersten Schritt löschen
-            DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(verlaufSchrittZurueck.Schritt, dachDaten, True)
+            DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(verlaufSchrittZurueck.ArbeitsSchritt, dachDaten, True)
 
 
             ' letzten Schritt entfernen 
@@ -82,9 +82,9 @@ Partial Public Class UserDachZeichnung
 
             ' Undo takes the newest entry, the last one in the list.
             Dim verlaufSchrittZurueck As Verlauf = listDatenDachzeichnungZurueck(listDatenDachzeichnungZurueck.Count - 1)
-            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.DachDatenKopieren(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Call ladeVerlauf(verlaufSchrittZurueck)
-            Call DatenDachzeichnungSpeichernArbeitsschritt(verlaufSchrittZurueck.Schritt, dachDaten)
+            Call DatenDachzeichungVorNeuemArbeitsschrittSpeichernVor(verlaufSchrittZurueck.ArbeitsSchritt, dachDaten)
 
             ' letzten Schritt entfernen 
             For Each schritt As Verlauf In listDatenDachzeichnungZurueck

@@ -25,5 +25,31 @@ Partial Class UserDachZeichnung
         Global.ModPVscout.g_projekt.Geaendert = True
     End Sub
 
+    ''' <summary>So viele Schritte halten die Listen zum Rückgängigmachen und Wiederholen höchstens (Verlauf.MaxSchritte).</summary>
+    Private ReadOnly Property CMaxZurueckSchritte As Integer
+        Get
+            Return Galnelio.Dachzeichnung.Data.Verlauf.MaxSchritte
+        End Get
+    End Property
+
+    ''' <summary>Der älteste Schritt steht vorn in den Verlaufslisten (neue werden angehängt).</summary>
+    Private ReadOnly Property IndexErsterSchritt As Integer
+        Get
+            Return 0
+        End Get
+    End Property
+
+    ''' <summary>Die ID des Daches dieser Ansicht, mit der jeder Verlaufsschritt gekennzeichnet wird.</summary>
+    Private ReadOnly Property CurrentRoofID As Integer
+        Get
+            Return Me.Roof1.ID
+        End Get
+    End Property
+
+    ''' <summary>Stellt das Dach so her, wie der Verlaufsschritt es gespeichert hat.</summary>
+    Private Sub ladeVerlauf(ByVal p_Verlauf As Galnelio.Dachzeichnung.Data.Verlauf)
+        Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
+    End Sub
+
 End Class
 End Namespace

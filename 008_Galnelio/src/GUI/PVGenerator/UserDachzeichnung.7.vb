@@ -298,7 +298,7 @@ Partial Public Class UserDachZeichnung
             Exit Sub
         End If
 
-        arbeitschritt = p_dachzeichnung.Arbeitschritt
+        arbeitschritt = p_dachzeichnung.ArbeitsSchritt
 
     End Sub
 #End Region
