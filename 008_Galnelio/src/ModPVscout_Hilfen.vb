@@ -116,6 +116,16 @@ Partial Public Module ModPVscout
         Return getAktuellesDach()
     End Function
 
+    ''' <summary>
+    ''' The PV generator being edited: the selected roof drawing, which holds its roof type, module, module
+    ''' orientation, mounting system and roof covering.
+    ''' </summary>
+    Private ReadOnly Property g_Generator As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return getAktiveDachzeichnung()
+        End Get
+    End Property
+
     ''' <summary>A roof of the project by its number, Nothing if there is none.</summary>
     Private Function sucheDach(ByVal p_DachID As Integer) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return Nothing
@@ -420,6 +430,80 @@ Partial Public Module ModPVscout
     ''' <summary>The worker the design runs on (set through AuslegungsBackgroundWorkerSetzen); Nothing until one is set.</summary>
     Private Function getAuslegungsBackgroundWorker() As System.ComponentModel.BackgroundWorker
         Return m_auslegungsBackgroundWorker
+    End Function
+
+    ''' <summary>Marks the project as changed since it was created, loaded or saved.</summary>
+    Public Sub setProjektGeaendert()
+        g_projekt.Geaendert = True
+    End Sub
+
+    ''' <summary>
+    ''' Performance ratio of a combination (Kombination.Data) from the site's irradiance frequencies and
+    ''' temperatures, with the curtailment factor, as the specific yield of a combination is computed.
+    ''' </summary>
+    Private Function getPerformanceRatio(ByVal p_Kombination As Object) As Double
+        Return Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor())
+    End Function
+
+    ''' <summary>Sorts combinations by performance ratio, the higher first.</summary>
+    Private Function CompareKombiNachPR(ByVal x As Object, ByVal y As Object) As Integer
+        Return getPerformanceRatio(y).CompareTo(getPerformanceRatio(x))
+    End Function
+
+    ''' <summary>Sorts combinations by number of inverters, the fewer first; equal numbers by performance ratio.</summary>
+    Private Function CompareKombiNachAnzWRUndPR(ByVal x As Object, ByVal y As Object) As Integer
+        Dim anzahl As Integer = DirectCast(x, Galnelio.Auslegung.Kombination.Data).getAnzahlWechselrichter().CompareTo(DirectCast(y, Galnelio.Auslegung.Kombination.Data).getAnzahlWechselrichter())
+        If anzahl <> 0 Then Return anzahl
+        Return CompareKombiNachPR(x, y)
+    End Function
+
+    ''' <summary>
+    ''' Latitude and longitude of the raw data record with that ID in the project site database;
+    ''' Single.MinValue when there is none (getAngenaeherteRohdatenAusDB then takes the project's site).
+    ''' </summary>
+    Private Function getDBLatitude(ByVal p_KompletteID As String) As Single
+        Dim rohdaten As ALVAVEL.Ertrag.Rohdaten = getRohdatenAusDB(p_KompletteID)
+        If rohdaten Is Nothing Then Return Single.MinValue
+        Return CSng(rohdaten.Latitude)
+    End Function
+
+    Private Function getDBLongitude(ByVal p_KompletteID As String) As Single
+        Dim rohdaten As ALVAVEL.Ertrag.Rohdaten = getRohdatenAusDB(p_KompletteID)
+        If rohdaten Is Nothing Then Return Single.MinValue
+        Return CSng(rohdaten.Longitude)
+    End Function
+
+    ''' <summary>
+    ''' Gibt alle Freischalter der Freischalterdatenbank als IFreischalter zurück (wie getElektrikIModulverteiler).
+    ''' </summary>
+    Public Function getElektrikIFreischalter() As List(Of Galnelio.Interface.Elektrik.IFreischalter)
+        Return getFreischalterDatabase.ConvertAll(Of Galnelio.Interface.Elektrik.IFreischalter)(New Converter(Of PVscout.Artikel.Freischalter, Galnelio.Interface.Elektrik.IFreischalter)(AddressOf ConvertFreischalter))
+    End Function
+
+    ''' <summary>Whether an inverter has no MPP tracker (the manual rewiring offers only inverters with trackers).</summary>
+    Public Function isOhneMppt(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return p_Wechselrichter.AnzahlMppTracker = 0
+    End Function
+
+    ''' <summary>
+    ''' The decimal values of a text file of the site data (one or more a line, separated by blanks, tabs or
+    ''' semicolons, written with a point); none when there is no file.
+    ''' </summary>
+    Private Function leseDezimalWerte(ByVal p_Datei As IO.StreamReader) As Decimal()
+        Dim werte As New List(Of Decimal)
+        If p_Datei Is Nothing Then Return werte.ToArray()
+        Do While Not p_Datei.EndOfStream
+            For Each feld As String In p_Datei.ReadLine().Split(New Char() {" "c, ControlChars.Tab, ";"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim wert As Decimal
+                If Decimal.TryParse(feld, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, wert) Then werte.Add(wert)
+            Next
+        Loop
+        Return werte.ToArray()
+    End Function
+
+    ''' <summary>Whether a file is a project file: its extension is the project file extension (getProjektdateiendung).</summary>
+    Private Function IstProjektDatei(ByVal p_Dateiname As String) As Boolean
+        Return String.Equals(IO.Path.GetExtension(p_Dateiname).TrimStart("."c), getProjektdateiendung(), StringComparison.OrdinalIgnoreCase)
     End Function
 
 End Module

@@ -63,7 +63,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             If m_Parent.tb_Anstellwinkel.Enabled Then
                 ' Read only while the field is enabled. CInt throws on text that is not a number.
-                p_Gestellsystem.Anstellwinkel = CInt(m_Parent.tb_Anstellwinkel.Text)
+                p_Gestellsystem.Anstellwinkel_grad = CInt(m_Parent.tb_Anstellwinkel.Text)
             End If
 
             If Me.lb_BodenSparrenhalter.SelectedIndex <> -1 Then
@@ -80,7 +80,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             If Me.cb_Klemmsystem.SelectedIndex <> -1 Then
                 ' PV-Modul Typ ist RAHMENLOS
-                If l_PVModul.Verlegesystem = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
+                If l_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
                     ' Print setup applies only to the clamp system matching the module frame.
                     ' Frameless modules need LAMINAT_ALUMINIUM_ELOXIERT, framed modules need
                     ' ALUMINIUM_ELOXIERT.

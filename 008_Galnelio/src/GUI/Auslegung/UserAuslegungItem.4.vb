@@ -25,18 +25,18 @@ Partial Public Class UserAuslegungItem
         End If
 
         With Me.m_Verschaltung
-            For Each item As Anschlussklemme.Data In .PositionList.ToArray()
+            For Each item As Anschlussklemme.Data In .ArrAnschlussklemmen.ArrAnschlussklemmen
                 If item Is Nothing Then
                     Continue For
                 End If
-                m_anzModule += item.Anzahl
+                m_anzModule += item.AnzStrings * item.AnzModuleProString
             Next
 
             ' Only direct child picture boxes get the menu; unsetVerschaltung removes it from the
             ' same set.
             For Each ctrl As Control In Me.Controls
-                If TypeOf ctrl Is PictureBox Then
-                    With DirectCast(ctrl, PictureBox)
+                If TypeOf ctrl Is Windows.Forms.PictureBox Then
+                    With DirectCast(ctrl, Windows.Forms.PictureBox)
                         .ContextMenu = Me.m_menuItems
                         .Cursor = Cursors.Hand
                     End With
@@ -51,8 +51,8 @@ Partial Public Class UserAuslegungItem
         m_Verschaltung = Nothing
         m_AnzahlVerschaltung = 0
         For Each ctrl As Control In Me.Controls
-            If TypeOf ctrl Is PictureBox Then
-                With DirectCast(ctrl, PictureBox)
+            If TypeOf ctrl Is Windows.Forms.PictureBox Then
+                With DirectCast(ctrl, Windows.Forms.PictureBox)
                     .ContextMenu = Nothing
                 End With
             End If
@@ -66,14 +66,14 @@ Partial Public Class UserAuslegungItem
             Me.m_AnzahlVerschaltung = p_anzahlVerschaltung
 
             lblAnzahlVerschaltungen.Text = NUMBERFORMAT.FormatString(p_anzahlVerschaltung)
-            Me.ucl_titel.Titel = p_str
+            Me.LblItem22_Spalte.Text = p_str
 
             m_verschaltungsNummer = p_VerschaltungsNummer
             m_KombinationNummer = p_numKombination
 
             Dim moduleList As New List(Of PVModul)
 
-            For Each item As Anschlussklemme.Data In m_Verschaltung.PositionList.ToArray()
+            For Each item As Anschlussklemme.Data In m_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen
                 ' A null module passes the Contains test because none is ever added, so the next
                 ' check drops it.
                 If item Is Nothing OrElse moduleList.Contains(item.Modul) Then
@@ -90,7 +90,7 @@ Partial Public Class UserAuslegungItem
             Dim title As String = String.Empty
             For Each modul As PVModul In moduleList
                 ' Two modules "A" (300) and "B" (320) give "A 300 B 320 ", with a trailing space.
-                title = title & modul.Name & " " & modul.P_Max & " "
+                title = title & modul.Name & " " & modul.Pmpp_W & " "
             Next
 
 
@@ -135,7 +135,7 @@ Partial Public Class UserAuslegungItem
             With Me
                 .m_AnzahlVerschaltung = p_anzahlVerschaltung
 
-                .ucl_titel.Titel = p_str
+                .LblItem22_Spalte.Text = p_str
 
                 .m_verschaltungsNummer = p_VerschaltungsNummer
                 ' -1 marks a title set from a wiring passed in directly rather than from a
@@ -144,7 +144,7 @@ Partial Public Class UserAuslegungItem
 
                 Dim moduleList As New List(Of PVModul)
 
-                For Each item As Anschlussklemme.Data In p_Verschaltung.PositionList.ToArray()
+                For Each item As Anschlussklemme.Data In p_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen
                     If item Is Nothing OrElse moduleList.Contains(item.Modul) Then
                         Continue For
                     End If
@@ -153,7 +153,7 @@ Partial Public Class UserAuslegungItem
 
                 Dim title As String = String.Empty
                 For Each modul As PVModul In moduleList
-                    title = title & modul.Name & " " & modul.P_Max & " "
+                    title = title & modul.Name & " " & modul.Pmpp_W & " "
                 Next
 
 
@@ -173,7 +173,7 @@ Partial Public Class UserAuslegungItem
 
     Public Sub resetTitle()
         With Me
-            .ucl_titel.Titel = String.Empty
+            .LblItem22_Spalte.Text = String.Empty
             .lblTitle.Text = String.Empty
         End With
     End Sub
