@@ -186,7 +186,7 @@ Partial Public Class Projekt
         Dim aktBOM As Galnelio.Stueckliste.BillOfMaterials = Nothing
         Try
 
-            aktBOM = TryCast(m_stueckListenListe.getBOM(p_DachID, p_FeldID), Stueckliste.BillOfMaterials)
+            aktBOM = TryCast(m_stueckListenListe.getStueckliste(p_DachID, p_FeldID), Stueckliste.BillOfMaterials)
 
         Catch ex As Exception
 

@@ -134,7 +134,7 @@ Partial Public Class Projekt
 			If Not m_DiffStueckliste Is Nothing Then
 				' Added rows for this roof and field are appended after the computed rows. An
 				' exception here ends the appending, and the rows added so far are returned.
-				For Each objWs In m_DiffStueckliste.getStuecklisteByID(p_DachID, p_FeldID).Items
+				For Each objWs In m_DiffStueckliste.getStueckliste(p_DachID, p_FeldID).Items
 					objStueckliste.Items.Add(objWs)
 				Next
 			End If
