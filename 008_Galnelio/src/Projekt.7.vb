@@ -240,7 +240,7 @@ Partial Public Class Projekt
         ' Marks every module on every roof as unconnected (flag True).
         For Each dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung In DaecherListe
             For Each pvModul As Galnelio.Dachzeichnung.Data.PVModul In dachzeichnung.ListePVModule
-                pvModul.setUnverschaltet(True)
+                pvModul.IstVerschaltet = False
             Next
         Next
 
