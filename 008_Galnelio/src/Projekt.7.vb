@@ -205,7 +205,7 @@ Partial Public Class Projekt
         Dim aktUmsetzungDatum As DateTime = DateTime.Now
         ' Without header data, or with a date type not listed below, the current time is used.
         If Me.Projektdaten IsNot Nothing Then
-            Select Case CType(CType(Me, [Interface].Projekt.IModel).getTypDesDatumsFuerDruck, Typ.ArtenVonDatum)
+            Select Case Me.DruckeTypDatumFuerAusdrucke
                 Case Typ.ArtenVonDatum.CHANGE
                     ' Year 1 is the DateTime default, meaning the date was never set. In that case
                     ' the current time stays in place.
