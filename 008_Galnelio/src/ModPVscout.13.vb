@@ -80,7 +80,7 @@ Partial Module ModPVscout
             ' In Visual Basic, Nothing equals String.Empty here, so articles with a missing or
             ' empty number are left out.
             If x_artikel.ArtNr <> String.Empty Then
-                x_sw.WriteLine(CStrNull(x_artikel.ArtNr, Galnelio.ERP.OrderData.enumArtNrTypen.Quavitec_BN) & ";" & x_artikel.Name & ";" & x_artikel.Preis)
+                x_sw.WriteLine(CStrNull(x_artikel.ArtNr, Galnelio.ERP.OrderData.enumArtNrTypen.Quavitec_BN) & ";" & x_artikel.getBeschreibung1() & ";" & x_artikel.Preis)
             End If
         Next
 
@@ -154,7 +154,7 @@ Partial Module ModPVscout
             If x_artikel.ArtNr <> String.Empty Then
                 ' Unlike exportArtikelInCSV, the article number is written unchanged and the
                 ' supplier number takes the place of the price.
-                x_sw.WriteLine(x_artikel.ArtNr & ";" & x_artikel.Name & ";" & x_artikel.LiefernantenNummer)
+                x_sw.WriteLine(x_artikel.ArtNr & ";" & x_artikel.getBeschreibung1() & ";" & x_artikel.LiefernantenNummer)
             End If
         Next
 
