@@ -168,7 +168,7 @@ Partial Public Module ModPVscout
                 If getArtikelByArtikelnummer(A.Artikelnummer) Is Nothing OrElse getArtikelByArtikelnummer(A.Artikelnummer).Ausgelaufen Then
                     If getVerfuegbarkeitByArtikelnummer(A.Artikelnummer) IsNot Nothing OrElse getArtikelByArtikelnummer(A.Artikelnummer) IsNot Nothing Then
                         ' Columns use the same separator that the import splits on.
-                        l_ArtikelOhneVerfuegbarkeit.Add(A.Artikelnummer & r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(4296) & A.Bezeichnung & r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(4296) & A.Hersteller)
+                        l_ArtikelOhneVerfuegbarkeit.Add(A.Artikelnummer & r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(4296) & A.getBeschreibung1() & r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(4296) & A.Hersteller)
                     End If
                 End If
             End If
