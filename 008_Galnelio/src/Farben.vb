@@ -10,4 +10,7 @@ Public NotInheritable Class Farben
 
     Public Shared ReadOnly Schriftfarbe As Color = SystemColors.ControlText
 
+    ''' <summary>Die Farbe fehlerhafter Eingaben (das Rot, mit dem die Dachzeichnung Fehler zeigt, UserDachZeichnung.ColorFehler).</summary>
+    Public Shared ReadOnly Fehler As Color = Color.FromArgb(227, 0, 0)
+
 End Class

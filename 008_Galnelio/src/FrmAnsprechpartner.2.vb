@@ -200,12 +200,12 @@ Partial Public Class FrmAnsprechpartner
 
 	Private Sub setErrorAnsprechpartnerBereitsVorhanden()
 		'//Ansprechpartner ist bereits vorhanden, bitte etwas korrigieren!
-		Me.tbVorname.BackColor = Farben.Fehler
-		Me.tbNachname.BackColor = Farben.Fehler
+		Me.labVorName.BackColor = Farben.Fehler
+		Me.labNachName.BackColor = Farben.Fehler
 	End Sub
 	Private Sub resetErrorAnsprechpartnerBereitsVorhanden()
-		Me.tbVorname.BackColor = Farben.Fehler
-		Me.tbNachname.BackColor = Farben.Fehler
+		Me.labVorName.BackColor = Farben.Fehler
+		Me.labNachName.BackColor = Farben.Fehler
 	End Sub
 
 	''' <summary>
@@ -224,18 +224,18 @@ Partial Public Class FrmAnsprechpartner
 	''' </summary>
 	Private Sub schreibeWerte(ByVal p_Ansprechpartner As Ansprechpartner)
 		If Not p_Ansprechpartner Is Nothing Then
-			Me.tbVorname.Text = p_Ansprechpartner.Vorname
-			Me.tbNachname.Text = p_Ansprechpartner.Nachname
+			Me.labVorName.Text = p_Ansprechpartner.Vorname
+			Me.labNachName.Text = p_Ansprechpartner.Nachname
 			Me.tbBezeichnung.Text = p_Ansprechpartner.NachnameVorname
-			Me.tbTelefon.Text = p_Ansprechpartner.Tel
-			Me.tbEMail.Text = p_Ansprechpartner.Email
+			Me.labPhone.Text = p_Ansprechpartner.Tel
+			Me.labEmail.Text = p_Ansprechpartner.Email
 			setDaten()
 		Else
-			Me.tbVorname.Text = String.Empty
-			Me.tbNachname.Text = String.Empty
+			Me.labVorName.Text = String.Empty
+			Me.labNachName.Text = String.Empty
 			Me.tbBezeichnung.Text = String.Empty
-			Me.tbTelefon.Text = String.Empty
-			Me.tbEMail.Text = String.Empty
+			Me.labPhone.Text = String.Empty
+			Me.labEmail.Text = String.Empty
 		End If
 	End Sub
 
