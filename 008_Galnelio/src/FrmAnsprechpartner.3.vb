@@ -23,18 +23,18 @@ Partial Public Class FrmAnsprechpartner
         ' highlighted in one pass.
         checkValues = True
 
-        If String.IsNullOrEmpty(tbNN.Text) Then
-            tbNN.BackColor = color_pflichtfeld
+        If String.IsNullOrEmpty(labNachName.Text) Then
+            labNachName.BackColor = color_pflichtfeld
             checkValues = False
         Else
-            tbNN.BackColor = SystemColors.Window
+            labNachName.BackColor = SystemColors.Window
         End If
 
-        If String.IsNullOrEmpty(tbVN.Text) Then
-            tbVN.BackColor = color_pflichtfeld
+        If String.IsNullOrEmpty(labVorName.Text) Then
+            labVorName.BackColor = color_pflichtfeld
             checkValues = False
         Else
-            tbVN.BackColor = SystemColors.Window
+            labVorName.BackColor = SystemColors.Window
         End If
 
     End Function
@@ -44,8 +44,8 @@ Partial Public Class FrmAnsprechpartner
     ''' </summary>
     ''' <returns>Ansprechpartner</returns>
     Private Function getBenutzerAnsprechpartnerVonGUI() As Ansprechpartner
-        Return New Ansprechpartner(CStr(Me.tbNN.Text), _
-                                   CStr(Me.tbVN.Text), _
+        Return New Ansprechpartner(CStr(Me.labNachName.Text), _
+                                   CStr(Me.labVorName.Text), _
                                    CStr(Me.tbFirma.Text), _
                                    CStr(Me.tbAbteilung.Text), _
                                    CStr(Me.tbPosition.Text))
@@ -78,7 +78,7 @@ Partial Public Class FrmAnsprechpartner
     ''' </summary>
     ''' <returns>gewählter Ansprechpartner</returns>
     Public Function getBenutzerAnsprechpartnerByDialogResultOK() As Ansprechpartner
-        Return Me.getBenutzerAnsprechpartnerVonListView(Me.lvASPListe)
+        Return Me.getBenutzerAnsprechpartnerVonListView(Me.lsvAnsprechpartner)
     End Function
 
     ''' <summary>
@@ -93,7 +93,7 @@ Partial Public Class FrmAnsprechpartner
         Dim p_dateiName As String
         Dim p_ansprechpartnerListe As List(Of Ansprechpartner)
 
-        Me.btUebernehmeAnsprechpartner.Enabled = False
+        Me.buUebernehmeAnsprechpartner.Enabled = False
 
         p_ansprechpartnerListe = New List(Of Ansprechpartner)
 
@@ -223,7 +223,7 @@ Partial Public Class FrmAnsprechpartner
         Me.setVorausplanung(False)
 
         'Die Adresse übernehmen
-        Me.schreibeAnsprechpartnerImGUI(Me.getBenutzerAnsprechpartnerVonListView(Me.lvASPListe))
+        Me.schreibeAnsprechpartnerImGUI(Me.getBenutzerAnsprechpartnerVonListView(Me.lsvAnsprechpartner))
 
         Me.tbSuche.Text = ""
     End Sub
@@ -237,12 +237,12 @@ Partial Public Class FrmAnsprechpartner
         Me.setVorausplanung(False)
 
         If Not m_AnsprechpartnerListe Is Nothing Then
-            If Not Me.lvASPListe.SelectedItems Is Nothing Then
+            If Not Me.lsvAnsprechpartner.SelectedItems Is Nothing Then
                 ' With several rows selected, only the first one is used.
-                If Me.lvASPListe.SelectedItems.Count > 0 AndAlso Not Me.lvASPListe.SelectedItems(0) Is Nothing Then
+                If Me.lsvAnsprechpartner.SelectedItems.Count > 0 AndAlso Not Me.lsvAnsprechpartner.SelectedItems(0) Is Nothing Then
                     For Each p_ansprechpartner As Ansprechpartner In m_AnsprechpartnerListe
-                        If String.Equals(p_ansprechpartner.Nachname, Me.lvASPListe.SelectedItems(0).SubItems(1).Text) Then
-                            If String.Equals(CStr(p_ansprechpartner.Vorname), Me.lvASPListe.SelectedItems(0).SubItems(2).Text) Then
+                        If String.Equals(p_ansprechpartner.Nachname, Me.lsvAnsprechpartner.SelectedItems(0).SubItems(1).Text) Then
+                            If String.Equals(CStr(p_ansprechpartner.Vorname), Me.lsvAnsprechpartner.SelectedItems(0).SubItems(2).Text) Then
                                 ' Hands out Clone() rather than the stored entry. Only the first
                                 ' contact with matching names is adopted, and Exit Sub stops the
                                 ' search there.
@@ -269,7 +269,7 @@ Partial Public Class FrmAnsprechpartner
         If Not Me.m_AnsprechpartnerListe Is Nothing Then
             ' This is Nothing unless exactly one row is selected. In that case nothing is removed
             ' and the event is not raised.
-            p_ansprechpartner = Me.getBenutzerAnsprechpartnerVonListView(Me.lvASPListe)
+            p_ansprechpartner = Me.getBenutzerAnsprechpartnerVonListView(Me.lsvAnsprechpartner)
             If p_ansprechpartner Is Nothing Then Exit Sub
             ' The instance is newly built from the row, so List.Remove finds an entry only through
             ' Ansprechpartner's Equals. If nothing matches, the list stays unchanged and the event
@@ -293,15 +293,15 @@ Partial Public Class FrmAnsprechpartner
         If Not Me.getBenutzerAnsprechpartnerByDialogResultOK Is Nothing Then
 
             ' Leaves the handler when either button does not exist.
-            If Me.btUebernehmeAnsprechpartner Is Nothing Then Exit Sub
-            If Me.btEditAPListe Is Nothing Then Exit Sub
+            If Me.buUebernehmeAnsprechpartner Is Nothing Then Exit Sub
+            If Me.buEdit Is Nothing Then Exit Sub
 
             If Me.lvListeImportExport.SelectedItems.Count <= 0 Then
-                Me.btUebernehmeAnsprechpartner.Enabled = False
+                Me.buUebernehmeAnsprechpartner.Enabled = False
                 Exit Sub
             End If
 
-            Me.btUebernehmeAnsprechpartner.Enabled = True
+            Me.buUebernehmeAnsprechpartner.Enabled = True
 
         End If
     End Sub
