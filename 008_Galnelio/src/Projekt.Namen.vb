@@ -102,6 +102,13 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Kombinationen (KombinationListe) unter dem Namen der Speicherpräsentation.</summary>
+    Public ReadOnly Property m_Kombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+    End Property
+
     Public Function getAuslegung() As Galnelio.Auslegung.Kombination.DataList
         Return m_kombination
     End Function
@@ -428,6 +435,11 @@ Partial Public Class Projekt
     Public Sub setLastgangTyp(ByVal p_LastgangTyp As String)
         m_LastprofilTyp_Gewaehlt = p_LastgangTyp
     End Sub
+
+    ''' <summary>Der Lastgang des Projekts (Lastprofil), wie die Speicherberechnung ihn liest.</summary>
+    Public Function getAktuellenLastgang() As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+        Return TryCast(Lastprofil, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+    End Function
 
     Public ReadOnly Property Lastgang_Typ() As String
         Get
