@@ -52,7 +52,7 @@ Partial Module ModPVscout
             Next
 
             If r_Materialliste.Items IsNot Nothing Then
-                Array.Sort(r_Materialliste.Items)
+                r_Materialliste.Items.Sort()
             End If
 
             If mat.Items IsNot Nothing Then
