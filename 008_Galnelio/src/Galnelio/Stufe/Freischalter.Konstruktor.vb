@@ -9,7 +9,7 @@ Namespace Galnelio.Stufe
             MyBase.New()
         End Sub
 
-        Public Sub New(ByVal p_Freischalter As PVscout.Artikel.Freischalter, ByVal p_Anzahl As Integer)
+        Public Sub New(ByVal p_Freischalter As Global.PVscout.Artikel.Freischalter, ByVal p_Anzahl As Integer)
             MyBase.New(p_Anzahl)
             m_Freischalter = p_Freischalter
         End Sub
