@@ -53,6 +53,13 @@ Namespace Style.Font
             End If
         End Function
 
+        ''' <summary>Name der Standardschriftart (wie getDefaultFontFamily).</summary>
+        Public Shared ReadOnly Property FontName As String
+            Get
+                Return getDefaultFontFamily()
+            End Get
+        End Property
+
         Public Shared Function getSpecialFontFamily() As String
             If (PVscout20Design()) Then
                 Return "Microsoft Sans Serif"
