@@ -28,7 +28,7 @@ Partial Public Class UserVerkabelungitem
 
             Me.Cursor = Cursors.Hand
 
-            text = holeTooltipText(PerepherieIndex.YST)
+            text = gettooltiptext(PerepherieIndex.YST)
 
             zeichneKabel45(m_ColorHighlighting)
 
@@ -53,7 +53,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 ' Resetting the previous region first means only one section stays highlighted.
@@ -125,7 +125,7 @@ Partial Public Class UserVerkabelungitem
 
             zeichneKabel01(m_ColorHighlighting)
 
-            text = holeTooltipText(PerepherieIndex.WR)
+            text = gettooltiptext(PerepherieIndex.WR)
 
             RemoveToolTip(m_tt01)
             m_tt01.SetToolTip(picKabel01, text)
@@ -159,7 +159,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungWRbisMV1_MouseLeave))
@@ -224,7 +224,7 @@ Partial Public Class UserVerkabelungitem
 
             zeichneKabel12(m_ColorHighlighting)
 
-            text = holeTooltipText(PerepherieIndex.DCF)
+            text = gettooltiptext(PerepherieIndex.DCF)
 
             RemoveToolTip(m_tt12)
             m_tt12.SetToolTip(picKabel12, text)
@@ -269,7 +269,7 @@ Partial Public Class UserVerkabelungitem
                 End If
 
                 If m_reset IsNot Nothing Then
-                    m_reset.zuruecksetzen()
+                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungDCTrennschalterbisYStecker_MouseLeave))

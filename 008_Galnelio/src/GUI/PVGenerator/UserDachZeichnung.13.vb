@@ -70,7 +70,7 @@ Partial Public Class UserDachZeichnung
             ' Each value is rounded before it is added, so the totals are sums of whole numbers.
             ' For example, two loads of 12.4 add up to 24, not 25. Only positive side loads count,
             ' and modules without Auflast are skipped.
-            For Each v_modul In CType(Me.Zeichnung.Elemente, RoofElemente).ListePVModule
+            For Each v_modul In CType(Me.Zeichnung.RoofElemente, RoofElemente).ListePVModule
                 If Not v_modul.Auflast Is Nothing Then
                     v_summeFreiflaeche += Math.Round(v_modul.Auflast.Freiflaeche)
                     If v_modul.Auflast.AuflastOben > 0 Then
@@ -113,13 +113,13 @@ Partial Public Class UserDachZeichnung
                     getFromMainFrame.entferneWarning(v_warnmessageNeigung)
                 End If
 
-                If ModuldickeZugelassen(p_dz) Then
+                If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen_Dicke(p_dz) Then
                     getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.moduldicke_msg)
                 Else
                     getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.moduldicke_msg)
                 End If
 
-                If ModulabmessungenZugelassen(p_dz) Then
+                If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen_Abmessung(p_dz) Then
                     getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.modulabmessungen_msg)
                 Else
                     getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.modulabmessungen_msg)
@@ -176,7 +176,7 @@ Partial Public Class UserDachZeichnung
         End If
 
         ' This runs outside both branches, so the frame warning is updated for every system.
-        If ModulrahmenZugelassen(p_dz) Then
+        If Global.Obrotor.Modul.PVModulzulassung.ist_PVModul_Zugelassen(p_dz) Then
             getFromMainFrame.entferneWarning(Global.Obrotor.Modul.PVModulzulassung.modulrahmen_msg)
         Else
             getFromMainFrame.zeigeWarning(Global.Obrotor.Modul.PVModulzulassung.modulrahmen_msg)

@@ -124,7 +124,7 @@ Namespace Zenlalio.Modulfeld
                     For Each teilReihe In reihe
                         ' The length is divided by 1000, then by 1.65, and rounded up. For
                         ' example, 5000 gives 3.03, which becomes 4. A length of 0 gives 0.
-                        _anzahlRueckwand += CInt(Math.Ceiling(teilReihe.Laenge / 1000.0 / 1.65))
+                        _anzahlRueckwand += CInt(Math.Ceiling(teilReihe.Laenge_mm / 1000.0 / 1.65))
                     Next
                 Next
                 Return _anzahlRueckwand
@@ -257,7 +257,7 @@ Namespace Zenlalio.Modulfeld
             r_bedarfsListe.AnzahlEndklemmen_St = Me.anzahlEndklemmen + r_bedarfsListe.AnzahlEndklemmen_St
             r_bedarfsListe.AnzahlMittelklemmen_St = Me.anzahlMittelklemmen + r_bedarfsListe.AnzahlMittelklemmen_St
             r_bedarfsListe.AnzahlRueckwaende = Me.anzahlRueckwand + r_bedarfsListe.AnzahlRueckwaende
-            r_bedarfsListe.AnzahlStuetzen = Me.anzahlStuetzen + r_bedarfsListe.AnzahlStuetzen
+            r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St = Me.anzahlStuetzen + r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St
             ' Only modules outside the edge zones count toward this total.
             r_bedarfsListe.AnzahlModuleOhneRandbereich = Me.PvModule.Where(Function(modul) Not modul.IstInRandbereich).Count + r_bedarfsListe.AnzahlModuleOhneRandbereich
 

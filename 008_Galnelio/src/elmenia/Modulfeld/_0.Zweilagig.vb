@@ -212,8 +212,8 @@ Partial Public Class Zweilagig
         For Each pv1 As Galnelio.Dachzeichnung.Controls.PVModul In referenzModule
             ' The reference module is looked up again by ID, so the module instance held by this
             ' field is the one checked and extended.
-            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModulByID(pv1.ID)
-            If kannVerlaengertWerden(neuesModul, p_Richtung) Then
+            Dim neuesModul As Galnelio.Dachzeichnung.Controls.PVModul = getModul(pv1.ID)
+            If istModulRelevantZumVerlaengern(neuesModul, p_Richtung) Then
                 neueModule.Add(neuesModul)
             End If
         Next
@@ -238,10 +238,10 @@ Partial Public Class Zweilagig
             pv.CanSetPvmsItemsNow = False
         Next
 
-        ' The points are cleared first because setzeBefestigungsPunkte adds to the list, and old
+        ' The points are cleared first because setzeBefestigungsmittel adds to the list, and old
         ' points would otherwise stay alongside the new ones.
         BefestigungsPunkte.Clear()
-        setzeBefestigungsPunkte()
+        setzeBefestigungsmittel()
         setzeSchienenAuflastschienen()
 
     End Sub
@@ -285,7 +285,7 @@ Partial Public Class Zweilagig
                               Einstellungen.Raster, _
                               Me.Konsolenausrichtung)
 
-                setzeBefestigungsPunkte()
+                setzeBefestigungsmittel()
                 setzeSchienenAuflastschienen()
                 EndeSetzeGestellsystem()
                 ' This return means the loop below runs only when there is no roof construction.

@@ -169,14 +169,14 @@ Namespace PVscout.Gestellsystem.RALLATIX
 		End Property
 
 
-		Public ReadOnly Property EndklemmAbstand_m() As Decimal
+		Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
 			Get
 				If Me.getEndKlemme(Me.Modul) Is Nothing Then Return 0.03
 				Return Me.getEndKlemme(Me.Modul).AbstandPVModule_mm / 1000
 			End Get
 		End Property
 
-		Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IMontagehilfsmittel.HakenProQm
+		Public ReadOnly Property HakenProQm() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.HakenProQm
 			Get
 				Return Me.getHakenProQm
 			End Get
@@ -361,7 +361,7 @@ Namespace PVscout.Gestellsystem.RALLATIX
 			' Only the first rail listed for the rail type is used for length and the bill of
 			' materials. If the list is empty, no rail line is written and AnzahlVerbinder stays
 			' 0, so no connectors follow.
-			Dim alleVerbinder As List(Of Schiene) = ModDatenbankRALLATIX.bey(Me.Schienentyp)
+			Dim alleVerbinder As List(Of Schiene) = ModDatenbankRALLATIX.PassendeSchienenAusDB(Me.Schienentyp)
 
 			Dim AnzahlVerbinder As Integer = 0
 			Select Case True

@@ -83,6 +83,13 @@ Namespace PVscout.Gestellsystem.Lanvotra
             End Set
         End Property
 
+        ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
         Public Property Winddruck_kN_pro_m2 As Decimal
             Get
                 Return m_Winddruck_kN_pro_m2
@@ -192,6 +199,25 @@ Namespace PVscout.Gestellsystem.Lanvotra
             Get
                 ' Returns 0 (no tilt) unless a derived class overrides it.
                 Return 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
             End Get
         End Property
 
@@ -685,7 +711,7 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
         ' ##############################################################################################################################################################################################
         ' ##
-        Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+        Public Function getHakenProQm() As Decimal
             ' Without a hook, a statics table or table values, the result is 0 hooks per square
             ' metre.
             Dim hakenProQm As Double = 0
