@@ -1,5 +1,6 @@
 ' Helpers that the bracket lookup of ModDatenbankGarleRen (getDatabaseBuegelWelvotia) calls: whether a bracket
-' of the database is a current one, and the entry of an error in the trace log.
+' of the database is a current one, and the entry of an error in the trace log; the links and the picture the
+' module choice (FrmAuswahlModul) shows for a GarleRen module.
 Partial Module ModDatenbankGarleRen
 
     ''' <summary>
@@ -16,5 +17,17 @@ Partial Module ModDatenbankGarleRen
     Private Sub addFehlerLog(ByVal p_Text As String)
         Trace.TraceError(p_Text)
     End Sub
+
+    ''' <summary>
+    ''' The maker's link, the datasheet link, the 3D picture link and the top-view picture that the module
+    ''' choice shows for a GarleRen module. The module table (get_GarleRen_Module) has no columns for them,
+    ''' so they keep what is set and are empty otherwise.
+    ''' </summary>
+    Partial Friend Class GarleRenModul
+        Public Property link_Hersteller As String
+        Public Property link_Internetdatenblatt As String
+        Public Property link_Modulbild3D As String
+        Public Property Modulbild As System.Drawing.Image
+    End Class
 
 End Module
