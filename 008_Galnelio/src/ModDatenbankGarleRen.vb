@@ -105,7 +105,7 @@ Partial Module ModDatenbankGarleRen
     ''' Neuen Wert zurückgeben, da Garleren es nicht zurückgibt
     ''' </summary>
     Public Function getDatabaseBlecheWelvotia(ByVal p_Garleren As String, _
-                                               ByVal p_Oberflache As String, _
+                                               ByVal p_Oberflache As Object, _
                                                ByVal p_ArtDerVerblechung As ArtDerVerblechung, _
                                                ByVal p_BlechTyp As Integer) As Welvotia.Artikel.BlecheVerblechung
 
