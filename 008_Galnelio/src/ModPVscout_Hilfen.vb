@@ -506,4 +506,10 @@ Partial Public Module ModPVscout
         Return String.Equals(IO.Path.GetExtension(p_Dateiname).TrimStart("."c), getProjektdateiendung(), StringComparison.OrdinalIgnoreCase)
     End Function
 
+    ''' <summary>
+    ''' Separator between the storage article number and the inverter package number in the project's chosen
+    ''' storage entries, as the storage filter writes them (UserPVSpeicherFilter.getGewaehlteWechselrichterArtikelnummern).
+    ''' </summary>
+    Public Const ARTIKELNUMMERTRENNER As String = "|"
+
 End Module
