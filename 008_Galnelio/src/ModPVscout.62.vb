@@ -64,23 +64,23 @@ Partial Module ModPVscout
 
             ' On first creation every inverter is assigned to sub-distribution 0.
             For l = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
-                g_projekt.getWechselrichterItemByID(l).setAnschlussUVID_SolarCheck(0)
+                g_projekt.getWechselrichterItemByID(l).Unterverteilung = 0
             Next
 
             'loop through all UV
             For k = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
                 ' Only in this branch do material and laying method get applied to the new items;
                 ' appended items keep their defaults.
-                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
+                g_projekt.getUnterverteilungByID(k).KabelQuerschnitt_qmm = g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6))
 
                 'kabelmaterial der Unterverteilung zuordnen
                 If p_Kabelmaterial IsNot Nothing Then
-                    g_projekt.getUnterverteilungByID(k).setKabelmaterial(p_Kabelmaterial)
+                    g_projekt.getUnterverteilungByID(k).KabelMaterial = p_Kabelmaterial
                 End If
 
                 'kabelverlegeart der Unterverteilung zuordnen
                 If p_Kabelverlegeart IsNot Nothing Then
-                    g_projekt.getUnterverteilungByID(k).setKabelverlegeart(p_Kabelverlegeart)
+                    g_projekt.getUnterverteilungByID(k).KabelVerlegeart = p_Kabelverlegeart
                 End If
             Next
         ElseIf Zaehler > p_AnzahlUV Then
@@ -96,14 +96,14 @@ Partial Module ModPVscout
                 ' sub-distribution 0, which still exists because p_AnzahlUV > 0.
                 For m = Zaehler - 1 To p_AnzahlUV Step -1
                     For o = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
-                        If g_projekt.getWechselrichterItemByID(o).getAnschlussUVID_SolarCheck <> m Then Continue For
-                        g_projekt.getWechselrichterItemByID(o).setAnschlussUVID_SolarCheck(0)
+                        If g_projekt.getWechselrichterItemByID(o).Unterverteilung <> m Then Continue For
+                        g_projekt.getWechselrichterItemByID(o).Unterverteilung = 0
                     Next
                 Next
             Else
                 For p = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                     ' With no sub-distributions left, -1 marks an inverter as unassigned.
-                    g_projekt.getWechselrichterItemByID(p).setAnschlussUVID_SolarCheck(-1)
+                    g_projekt.getWechselrichterItemByID(p).Unterverteilung = -1
                 Next
 
                 ' The list is reset to Nothing so the next call with a count above zero rebuilds
@@ -120,15 +120,15 @@ Partial Module ModPVscout
                 For q = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
                     ' An inverter may still hold an ID from an earlier, larger list; if it matches
                     ' a newly appended index it is moved back to 0.
-                    If g_projekt.getWechselrichterItemByID(q).getAnschlussUVID_SolarCheck <> n Then Continue For
-                    g_projekt.getWechselrichterItemByID(q).setAnschlussUVID_SolarCheck(0)
+                    If g_projekt.getWechselrichterItemByID(q).Unterverteilung <> n Then Continue For
+                    g_projekt.getWechselrichterItemByID(q).Unterverteilung = 0
                 Next
             Next
 
             ' Only appended items get the computed minimum cross-section; existing items keep the
             ' values already set on them.
             For k = Zaehler To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
-                g_projekt.getUnterverteilungByID(k).setMinimalerQueschnittAC_AbUV_qmm(g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6)))
+                g_projekt.getUnterverteilungByID(k).KabelQuerschnitt_qmm = g_projekt.ACAnschlussplan.getMinimalerQueschnittAC_AbUV_qmm(k, New Decimal(6))
             Next
         End If
 
@@ -148,7 +148,7 @@ Partial Module ModPVscout
         If g_projekt Is Nothing Then Return
         If g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem Is Nothing Then Return
         If g_projekt.getUnterverteilungByID(p_UnterverteilungID) Is Nothing Then Return
-        g_projekt.getUnterverteilungByID(p_UnterverteilungID).setKabellaenge_m(p_Kabellaenge_m)
+        g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelLaenge_m = p_Kabellaenge_m
         setSpannungsabfallUV(p_UnterverteilungID)
     End Sub
 
@@ -158,7 +158,7 @@ Partial Module ModPVscout
         If g_projekt.getUnterverteilungByID(p_UnterverteilungID) Is Nothing Then Return
 
         ' The entered cross-section overwrites the computed minimum stored on the item.
-        g_projekt.getUnterverteilungByID(p_UnterverteilungID).setMinimalerQueschnittAC_AbUV_qmm(p_Kabelquerschnitt_qmm)
+        g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelQuerschnitt_qmm = p_Kabelquerschnitt_qmm
         setSpannungsabfallUV(p_UnterverteilungID)
     End Sub
 
@@ -171,10 +171,10 @@ Partial Module ModPVscout
         'Spannungsabfall in UV
 
         'Punkt 9 + 10
-        Dim u_leitung As Decimal = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(g_projekt.getUnterverteilungByID(p_UnterverteilungID).getKabellaenge_m, g_projekt.getUnterverteilungByID(p_UnterverteilungID).getMinimalerQueschnittAC_AbUV_qmm, g_projekt.getUnterverteilungByID(p_UnterverteilungID).getKabelmaterial, New Decimal(20))
+        Dim u_leitung As Decimal = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelLaenge_m, g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelQuerschnitt_qmm, g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelMaterial, New Decimal(20))
 
         'Punkt 11
-        g_projekt.getUnterverteilungByID(p_UnterverteilungID).setSpannungsabfallInProzent_UV(g_projekt.getStromkreisUVByID(p_UnterverteilungID).getSpannungsabfallInProzent(Decimal.One, u_leitung, New Decimal(230)))
+        g_projekt.getUnterverteilungByID(p_UnterverteilungID).Spannungsabfall_prozent = g_projekt.getStromkreisUVByID(p_UnterverteilungID).getSpannungsabfallInProzent(Decimal.One, u_leitung, New Decimal(230))
 
     End Sub
 
@@ -186,7 +186,7 @@ Partial Module ModPVscout
 
         ' Reassigning an inverter can affect both its old and its new sub-distribution, so all
         ' drops are recomputed.
-        g_projekt.getWechselrichterItemByID(p_WechselrichterID).setAnschlussUVID_SolarCheck(p_UnterverteilungID)
+        g_projekt.getWechselrichterItemByID(p_WechselrichterID).Unterverteilung = p_UnterverteilungID
 
         'Calc Spannungsabfall in Leitung -> UV Kabelwiderstand
         For i As Integer = 0 To g_projekt.ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem.Count - 1
@@ -197,13 +197,13 @@ Partial Module ModPVscout
 
     Public Sub g_dlgMain_Kabelquerschnitt_AbHV_Changed(ByVal sender As Object, ByVal p_Kabelquerschnitt_qmm As Decimal)
         If g_projekt Is Nothing Then Return
-        g_projekt.getHauptverteilung.setMinimalerQueschnittAC_AbUV_qmm(p_Kabelquerschnitt_qmm)
+        g_projekt.getHauptverteilung.KabelQuerschnitt_qmm = p_Kabelquerschnitt_qmm
         SetSpannungsabfallAbHV()
     End Sub
 
     Public Sub g_dlgMain_Kabellaenge_AbHV_Changed(ByVal sender As Object, ByVal p_Kabellaenge_m As Decimal)
         If g_projekt Is Nothing Then Return
-        g_projekt.getHauptverteilung.setKabellaenge_m(p_Kabellaenge_m)
+        g_projekt.getHauptverteilung.KabelLaenge_m = p_Kabellaenge_m
         SetSpannungsabfallAbHV()
     End Sub
 
@@ -211,24 +211,24 @@ Partial Module ModPVscout
         If g_projekt Is Nothing Then Return
         ' Unlike length, cross-section and material, a change of laying method triggers no voltage
         ' drop recalculation.
-        g_projekt.getHauptverteilung.setKabelverlegeart(p_KabelVerlegeart)
+        g_projekt.getHauptverteilung.KabelVerlegeart = p_KabelVerlegeart
     End Sub
 
     Public Sub g_dlgMain_KabelmaterialHV_Changed(ByVal sender As Object, ByVal p_Kabelmaterial As Kabelmaterial)
         If g_projekt Is Nothing Then Return
-        g_projekt.getHauptverteilung.setKabelmaterial(p_Kabelmaterial)
+        g_projekt.getHauptverteilung.KabelMaterial = p_Kabelmaterial
         SetSpannungsabfallAbHV()
     End Sub
 
     Public Sub g_dlgMain_Kabelquerschnitt_AbZaehler_Changed(ByVal sender As Object, ByVal p_Kabelquerschnitt_qmm As Decimal)
         If g_projekt Is Nothing Then Return
-        g_projekt.getMessung.setMinimalerQueschnittAC_AbUV_qmm(p_Kabelquerschnitt_qmm)
+        g_projekt.getMessung.KabelQuerschnitt_qmm = p_Kabelquerschnitt_qmm
         SetSpannungsabfallAbZaehler()
     End Sub
 
     Public Sub g_dlgMain_Kabellaenge_AbZaehler_Changed(ByVal sender As Object, ByVal p_Kabellaenge_m As Decimal)
         If g_projekt Is Nothing Then Return
-        g_projekt.getMessung.setKabellaenge_m(p_Kabellaenge_m)
+        g_projekt.getMessung.KabelLaenge_m = p_Kabellaenge_m
         SetSpannungsabfallAbZaehler()
     End Sub
 
@@ -236,7 +236,7 @@ Partial Module ModPVscout
         If g_projekt Is Nothing Then Return
         ' As with the main distribution, the laying method is only stored here; no recalculation
         ' follows.
-        g_projekt.getMessung.setKabelverlegeart(p_KabelVerlegeart)
+        g_projekt.getMessung.KabelVerlegeart = p_KabelVerlegeart
     End Sub
 
 #End Region
