@@ -119,7 +119,7 @@ Partial Public Module ModPVscout
                             ' A warning needs the MPP current to still fit under the tracker
                             ' limit. With a limit of 20 A, Isc 11 A and Impp 9.5 A, the bounds are
                             ' 1.82 and 2.1, so 2 parallel strings return True.
-                            If (CDec(l_Verschaltung.Strings(j)) < l_Verschaltung.Wechselrichter.getMaxEingangsstrom(j) / l_Verschaltung.Modul(j).getImpp(getTemperaturMax(), 1000D, False)) Then
+                            If (CDec(l_Verschaltung.Strings(j)) < l_Verschaltung.Wechselrichter.getMaxEingangsstrom(j) / l_Verschaltung.Modul(j).getIMpp_A(getTemperaturMax(), 1000D, False)) Then
                                 ' The first matching tracker ends the search, so later trackers
                                 ' and Verschaltungen are not looked at.
                                 Return True
@@ -164,10 +164,10 @@ Partial Public Module ModPVscout
         For i = 0 To iAnzahlMPPT
             If (p_Verschaltung.Modul(i) IsNot Nothing) Then
                 'Nur Module mit 60 bis 72 Zellen sind zulässig
-                If (p_Verschaltung.Modul(i).Zellenanzahl < 60) Then
+                If (p_Verschaltung.Modul(i).GetZellenanzahl() < 60) Then
                     Return False
                 End If
-                If (p_Verschaltung.Modul(i).Zellenanzahl > 72) Then
+                If (p_Verschaltung.Modul(i).GetZellenanzahl() > 72) Then
                     Return False
                 End If
             End If
