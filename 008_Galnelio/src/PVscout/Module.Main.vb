@@ -62,8 +62,8 @@ Namespace Global
             End If
 
             'Größe des Daches festlegen
-            m_dachzeichnung_Dachzeichnung.Breite_mm = CDec((p_GartedorProjekt.groessterPunktX_m - p_GartedorProjekt.kleinsterPunktX_m) * 1000)
-            m_dachzeichnung_Dachzeichnung.Laenge_mm = CDec((p_GartedorProjekt.groessterPunktY_m - p_GartedorProjekt.kleinsterPunktY_m) * 1000)
+            m_dachzeichnung_Dachzeichnung.Breite_mm = CDec((p_GartedorProjekt.getGroessteXWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke()) * 1000)
+            m_dachzeichnung_Dachzeichnung.Laenge_mm = CDec((p_GartedorProjekt.getGroessteYWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke()) * 1000)
 
             'Die Dachpunkte werden jetzt gespeichert
             CType(m_dachzeichnung_Dachzeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint)
@@ -88,8 +88,8 @@ Namespace Global
                     'ListeDachEckpunkte im Dachdaten einlesen
                     'Dabei werden die Punkte direkt auf Null gezogen.
                     For Each l_Punkt As PointF In p_Item.ListeEckpunkteVonLinksUnten_m.ToArray()
-                        Dim l_KleinsterX As Single = p_GartedorProjekt.kleinsterPunktX_m
-                        Dim l_KleinsterY As Single = p_GartedorProjekt.kleinsterPunktY_m
+                        Dim l_KleinsterX As Single = p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke()
+                        Dim l_KleinsterY As Single = p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke()
                         Dim l_ListeVonPosPunkte As New List(Of System.Drawing.PointF)
                         ' Shifting by the smallest point puts the roof at the origin, e.g. (12.5,
                         ' 3.0) with minimum (10.0, 1.0) gives (2.5, 2.0).
@@ -110,12 +110,12 @@ Namespace Global
                     ' Wert is in millimetres, so the minimum is scaled up before subtracting and
                     ' the result is divided back to metres, e.g. 12500 mm with minimum 10 m gives
                     ' 2.5 m.
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.kleinsterPunktX_m * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.kleinsterPunktY_m * 1000) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
                     ' Corner order is start, then +X size, then -Y size, then back at the start X.
                     ' All modules share the same size.
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.kleinsterPunktX_m * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.kleinsterPunktY_m * 1000) / 1000))
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.kleinsterPunktX_m * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.kleinsterPunktY_m * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.kleinsterPunktX_m * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.kleinsterPunktY_m * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
 
                     Dim l_PVModul As New Galnelio.Dachzeichnung.Data.PVModul
                     l_PVModul.Index = l_IndexPVModul
