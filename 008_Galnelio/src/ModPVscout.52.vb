@@ -25,11 +25,11 @@ Partial Public Module ModPVscout
             ' An unknown article is added only for a negative quantity, as a stub carrying just
             ' the article number. With a positive quantity it is dropped, but the list is still
             ' refreshed below.
-            g_projekt.Stückliste.Add(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, olddata, -1))
+            g_projekt.Stückliste.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, olddata, -1))
         ElseIf p_Anzahl < 0 Then
             Dim m As New Galnelio.Artikel.Artikel
             m.ArtNr = p_Artikelnummer
-            g_projekt.Stückliste.Add(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, m, -1))
+            g_projekt.Stückliste.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, m, -1))
         End If
 
         ' p_func is called late-bound with a freshly built bill of materials, so the view is
