@@ -87,7 +87,7 @@ Partial Public Module ModPVscout
 
 			' The menu is enabled only when the multi-roof feature is unlocked and the sender has
 			' it active. The status text below is written only in that case.
-			getFrmMain().mnuLayoutDaecher.Enabled = IstMehrereDaecherFreigeschaltet() AndAlso sender.MehrereDaecherAktiv
+			getFrmMain().mnuLayoutDaecher.Enabled = IstMehrereDaecherFreigeschaltet() AndAlso sender.showMenuItemMehrereDaecher()
 
 			If getFrmMain().mnuLayoutDaecher.Enabled Then
 				If Not getFrmMain().Projektverwaltung Is Nothing Then
@@ -105,7 +105,7 @@ Partial Public Module ModPVscout
 				End If
 			End If
 
-			getFrmMain().setzeStatusLeiste_PVGeneratorinfos(-1, -1, IstMehrereDaecherFreigeschaltet() AndAlso sender.MehrereDaecherAktiv)
+			getFrmMain().setzeStatusLeiste_PVGeneratorinfos(-1, -1, IstMehrereDaecherFreigeschaltet() AndAlso sender.showMenuItemMehrereDaecher())
 		End If
 	End Sub
 
