@@ -60,7 +60,7 @@ Partial Public Module ModPVscout
 			Dim DachmenuItem As New Galnelio.Controls.Menue.ToolStripMenuItem
 			Dim Dachname As String
 
-			Dachname = dach.ToStringSecure
+			Dachname = dach.Name
 			Dachname = GetDachNameGekuerzt(Dachname, False)
 
 			DachmenuItem.Text = Dachname
@@ -98,7 +98,7 @@ Partial Public Module ModPVscout
 								statusLabel = getFrmMain().lblStatusLabel_SoloDaecher
 								' The empty string adds no separator, so the first roof's name
 								' follows the project name directly.
-								statusLabel.Text = statusLabel.Text & "" & getErstesDach().ToStringSecure
+								statusLabel.Text = statusLabel.Text & "" & getErstesDach().Name
 							End If
 						End If
 					End If
