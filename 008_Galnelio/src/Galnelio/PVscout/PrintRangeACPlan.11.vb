@@ -11,32 +11,32 @@ Partial Public Class PrintRangeACPlan
     ''' comes from the named constant, not from the number in the method name.
     ''' </summary>
     Public Shared Function getArial16Regular() As Font
-        Return New Font(fontfamily, c_XtraLargeSize, FontStyle.Regular)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_XtraLargeSize, FontStyle.Regular)
     End Function
 
     Public Shared Function getArial10Bold() As Font
-        Return New Font(fontfamily, c_BetweenLargeSize, FontStyle.Bold)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_BetweenLargeSize, FontStyle.Bold)
     End Function
     Public Shared Function getArial8Bold() As Font
-        Return New Font(fontfamily, c_mediumSize, FontStyle.Bold)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_mediumSize, FontStyle.Bold)
     End Function
 
     Public Shared Function getArial12Bold() As Font
         ' Uses the same size constant as getArial16Regular and getArialArial18Kursiv; only the
         ' style differs.
-        Return New Font(fontfamily, c_XtraLargeSize, FontStyle.Bold)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_XtraLargeSize, FontStyle.Bold)
     End Function
 
     Public Shared Function getArial21Bold() As Font
-        Return New Font(fontfamily, c_GiantSize, FontStyle.Bold)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_GiantSize, FontStyle.Bold)
     End Function
 
     Public Shared Function getArialArial18Kursiv() As Font
-        Return New Font(fontfamily, c_XtraLargeSize, FontStyle.Italic)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_XtraLargeSize, FontStyle.Italic)
     End Function
 
     Public Shared Function getArialArial10Kursiv() As Font
-        Return New Font(fontfamily, c_mediumSize, FontStyle.Italic)
+        Return New Font(CStr(Style.Font.Allgemein.FontName), Style.Font.Allgemein.c_mediumSize, FontStyle.Italic)
     End Function
 #End Region
 
