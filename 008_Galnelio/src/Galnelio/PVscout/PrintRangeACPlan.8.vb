@@ -97,7 +97,7 @@ Partial Public Class PrintRangeACPlan
     ''' </summary>
     ''' <param name="p_rect">Bezirk der Druckseite.</param>
     Private Sub druckeACAnschlussplan(ByVal p_rect As RectangleF)
-        Me.druckeACAnschlussplanSeite(p_rect)
+        Me.druckeACAnschlussPlanDetails(p_rect)
     End Sub
 
     ''' <summary>

@@ -230,7 +230,7 @@ Partial Public Class PrintRangeACPlan
     Public Const MM_PER_INCH As Single = 25.4!
 
     ''' <summary>
-    ''' Total sub-pages of the AC plan including the cover, taken from pages in reset and
+    ''' Total sub-pages of the AC plan including the cover, taken from getACAnschlussplanGesamtSeitenAnz in reset and
     ''' init_ACPlan.
     ''' </summary>
     Private m_GesamtSeiten_ACPlan As Integer
@@ -459,9 +459,9 @@ Partial Public Class PrintRangeACPlan
         ' Damit muss das Ausdrucken des DeckBlattes definitv stattfinden.
         Me.m_MustPrint_AuslegungACPlan = True
 
-        ' The total is read from pages only here and in init_ACPlan, so a later change to pages is
+        ' The total is read from getACAnschlussplanGesamtSeitenAnz only here and in init_ACPlan, so a later change is
         ' not seen until one of them runs again.
-        Me.m_GesamtSeiten_ACPlan = Me.pages
+        Me.m_GesamtSeiten_ACPlan = Me.getACAnschlussplanGesamtSeitenAnz()
 
         ' allow_ACPlan always returns True, so m_SeiteACPlan alone decides whether the AC plan is
         ' printed.
@@ -554,7 +554,7 @@ Partial Public Class PrintRangeACPlan
         Me.m_BereitsGezeichneteWechselrichterProUnteverteilung = 0
         Me.m_ErsteseiteAktuelleUnterverteilung = True
 
-        Me.m_GesamtSeiten_ACPlan = Me.pages
+        Me.m_GesamtSeiten_ACPlan = Me.getACAnschlussplanGesamtSeitenAnz()
 
         ' The brush and fonts are shared references, as in declareFonts. The two pens are built by
         ' their own functions on every call.
@@ -593,7 +593,7 @@ Partial Public Class PrintRangeACPlan
             p_printingArea.Y = p_printingArea.Y + 1
 
             ' Ausdrucken der einzelnen Seiten des AC-Anschlussplans
-            Me.druckeACAnschlussplanSeite(p_printingArea)
+            Me.druckeACAnschlussPlanDetails(p_printingArea)
             Me.m_aktuelleUnterseite_ACPlan += 1
         End If
 
@@ -611,7 +611,7 @@ Partial Public Class PrintRangeACPlan
     ''' <param name="p_printingArea"></param>
     ''' <remarks></remarks>
     Private Sub druckeACDeckblatt(ByVal p_printingArea As RectangleF)
-        Me.AC_Deckblatt_Uebersicht_Drucken(p_printingArea)
+        Me.ZeichneACAnschlussplanDeckblatt(p_printingArea)
     End Sub
 
 
