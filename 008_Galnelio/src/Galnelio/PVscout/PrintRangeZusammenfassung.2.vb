@@ -114,7 +114,7 @@ Namespace Galnelio.PVscout
 
       Select Case BlitzschutzAktiv
         Case True
-          p_printingArea = druckeBlitzschutzdaten(p_printingArea)
+          p_printingArea = druckeBlitzschutz(p_printingArea)
           p_printingArea = printingArea_verschieben(p_printingArea, 0, 5)
       End Select
 

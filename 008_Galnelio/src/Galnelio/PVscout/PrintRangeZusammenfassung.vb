@@ -103,7 +103,7 @@ Namespace Galnelio.PVscout
                 ' A False result means the page is not finished. The flag stays set and True is
                 ' returned, so the engine calls print again and the same page continues on the
                 ' next sheet.
-                If Not ZusammenfassungDruckeSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -127,7 +127,7 @@ Namespace Galnelio.PVscout
                     DirectCast(m_PrintEngine, PrintEngine).setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(0), SeitenAnzahl_ZusamenfassungSeite2)
                 End If
 
-                If Not ZusammenfassungDruckeSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -143,7 +143,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -155,7 +155,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
