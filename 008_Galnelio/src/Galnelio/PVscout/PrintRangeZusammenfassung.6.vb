@@ -28,7 +28,7 @@ Partial Public Class PrintRangeZusammenfassung
         Dim moDDZ As DatenDachzeichnung
         Dim bdbeh As DatenDachzeichnung
         Dim DDZ As DatenDachzeichnung
-        Dim moVelterex As Velterex
+        Dim moVelterex As Global.PVscout.BaseGestellsystem.Velterex
         Dim mlozd As LastberechnungAllgemein
         Dim DDD As IDach
         Dim auszuwertendeStandortdaten As IStandort
@@ -78,7 +78,7 @@ Partial Public Class PrintRangeZusammenfassung
 
         ' Only the first roof decides whether the project's preset snow and wind loads are printed
         ' instead of calculated ones.
-        If TypeOf m_DDZ(0).getOrigin Is Velterex AndAlso g_projekt.LastenVorgegeben Then
+        If TypeOf m_DDZ(0).getOrigin Is Global.PVscout.BaseGestellsystem.Velterex AndAlso g_projekt.LastenVorgegeben Then
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(021) & "", CStr(g_projekt.Schneelast_kN_m2), x_pos_Right, "", 0.0F, False)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(022) & "", CStr(g_projekt.Windlast_kN_m2), x_pos_Right, "", 0.0F, False)
         Else
@@ -131,8 +131,8 @@ Partial Public Class PrintRangeZusammenfassung
         ' Each roof with a Velterex origin and a terrain category prints its own row. Any other
         ' roof sets the flag for one shared fallback row.
         For Each bdbeh In m_DDZ
-            If TypeOf bdbeh.getOrigin Is Velterex AndAlso DirectCast(bdbeh.getOrigin, Velterex).Gelaendekategorie IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", DirectCast(bdbeh.getOrigin, Velterex).Gelaendekategorie.ToString(), x_pos_Right, "", 0.0F, False)
+            If TypeOf bdbeh.getOrigin Is Global.PVscout.BaseGestellsystem.Velterex AndAlso DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).Gelaendekategorie IsNot Nothing Then
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).Gelaendekategorie.ToString(), x_pos_Right, "", 0.0F, False)
             Else
                 kategorieFehlt = True
             End If
@@ -152,8 +152,8 @@ Partial Public Class PrintRangeZusammenfassung
         For Each DDZ In m_DDZ
             ' Only roofs with a Velterex origin print mounting-system rows. For a topology not
             ' handled below, only the topology row appears.
-            If TypeOf DDZ.getOrigin Is Velterex Then
-                moVelterex = DirectCast(DDZ.getOrigin, Velterex)
+            If TypeOf DDZ.getOrigin Is Global.PVscout.BaseGestellsystem.Velterex Then
+                moVelterex = DirectCast(DDZ.getOrigin, Global.PVscout.BaseGestellsystem.Velterex)
                 If moVelterex.Topologie IsNot Nothing Then
                     p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(725), moVelterex.Topologie.ToString(), x_pos_Right, "", 0.0F, False)
                     moVelterexTopologie = DirectCast(moVelterex.Topologie, Topologie)

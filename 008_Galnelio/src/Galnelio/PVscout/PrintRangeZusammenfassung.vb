@@ -438,6 +438,16 @@ Namespace Galnelio.PVscout
             Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
         End Function
 
+        ''' <summary>
+        ''' Ein Wert als Text mit seiner Einheit: p_wert im Format p_format (leer: das allgemeine
+        ''' Format der aktuellen Kultur), dahinter, wenn gegeben, ein Leerzeichen und p_einheit.
+        ''' </summary>
+        Private Function FormatiereWert(ByVal p_wert As Decimal, ByVal p_format As String, ByVal p_einheit As String) As String
+            Dim text As String = p_wert.ToString(p_format)
+            If String.IsNullOrEmpty(p_einheit) Then Return text
+            Return text & " " & p_einheit
+        End Function
+
         Private Function OffsetArea(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
             Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
         End Function
