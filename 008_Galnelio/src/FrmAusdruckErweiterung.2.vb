@@ -150,7 +150,7 @@ Partial Public Class FrmAusdruckErweiterung
       Return l_liste.ToArray()
     End If
 
-    l_liste.Add(New Galnelio.PVscout.PrintRangeFotos(ModPVscout.g_SettingsApplication))
+    l_liste.Add(New Galnelio.PVscout.PrintRangeFotos(ModDruck.AusdruckSW))
 
     Return l_liste.ToArray()
 
