@@ -99,25 +99,24 @@ Partial Public Class PrintRangeDachzeichnung
     Public Overrides Sub reset()
         m_SeiteGesamtansichtDrucken = m_SeiteGesamtansichtDruckenVorgabe AndAlso allow_Gesamtansicht()
 
-        ' DirectCast goes through CObj because the declared type of m_DDZ is not related to
-        ' DatenDachzeichnung at compile time, so the check happens only at run time. A different
-        ' runtime type throws InvalidCastException, and m_DDZ being Nothing throws
-        ' NullReferenceException. AndAlso skips the cast entirely when the preset is off.
+        ' The mounting system type of the drawing comes from its BaseGestellsystem
+        ' (GestellsystemManager.getGestellsystemTyp). m_DDZ being Nothing throws
+        ' NullReferenceException. AndAlso skips the lookup entirely when the preset is off.
         m_SeiteAluGridDrucken = m_SeiteAluGridDruckenVorgabe AndAlso
-            (DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100 OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS)
+            (Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100 OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100_PLUS)
 
         m_SeiteFixZInfoDrucken = m_SeiteFixZInfoDruckenVorgabe AndAlso
-            DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
+            Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
 
         m_SeiteZenlalioInfoDrucken = m_SeiteZenlalioInfoDruckenVorgabe AndAlso
-            (DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST OrElse
-             DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.ID = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED)
+            (Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST OrElse
+             Global.PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(DirectCast(CObj(m_DDZ), Global.PVscout.Dachzeichnung.DatenDachzeichnung).GestellsystemDefinition) = Global.PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED)
 
         ' The info page has no preset of its own. It is printed exactly when the AluGrid page is
         ' printed.
