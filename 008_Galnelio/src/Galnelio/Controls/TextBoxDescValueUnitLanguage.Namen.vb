@@ -80,15 +80,18 @@ Namespace Galnelio.Controls
         End Property
 
         ''' <summary>
-        ''' Der Text im Wertfeld, wie TextKeyValue.
+        ''' Der Wert im Wertfeld als Zahl (der Text TextKeyValue in der aktuellen Kultur; ein Text,
+        ''' der keine Zahl ist, gilt als 0).
         ''' </summary>
         <System.ComponentModel.Browsable(False)> _
-        Public Property Value As String
+        Public Property Value As Decimal
             Get
-                Return Me.TextKeyValue
+                Dim zahl As Decimal
+                Decimal.TryParse(Me.TextKeyValue, zahl)
+                Return zahl
             End Get
-            Set(ByVal value As String)
-                Me.TextKeyValue = value
+            Set(ByVal value As Decimal)
+                Me.TextKeyValue = value.ToString()
             End Set
         End Property
 

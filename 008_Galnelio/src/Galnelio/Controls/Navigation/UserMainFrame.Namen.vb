@@ -35,6 +35,23 @@ Namespace Galnelio.Controls.Navigation
             Return Me.SelectedElement
         End Function
 
+        ''' <summary>Zeigt die Seite (Maske) p_name im Inhaltsbereich, wie setAktive.</summary>
+        Public Sub zeigeSeite(ByVal p_name As String, ByVal p_VonHistory As Boolean)
+            Me.setAktive(p_name)
+        End Sub
+
+        ''' <summary>
+        ''' Übernimmt die Eingaben der Masken ins Projekt: jede Maske, die ihre Werte speichern kann
+        ''' (IReloadable), speichert sie.
+        ''' </summary>
+        Public Sub uebernehmeEingaben()
+            If Me.Elements Is Nothing Then Return
+            For Each eintrag As DictionaryEntry In Me.Elements
+                Dim maske As Galnelio.Controls.IReloadable = TryCast(eintrag.Value, Galnelio.Controls.IReloadable)
+                If maske IsNot Nothing Then maske.SaveMe()
+            Next
+        End Sub
+
     End Class
 
 End Namespace
