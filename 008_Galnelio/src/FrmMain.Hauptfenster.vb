@@ -481,6 +481,11 @@ Partial Public Class FrmMain
         Me.userAuswahlModultyp_Changed(sender, p_PVModul)
     End Sub
 
+    ''' <summary>Die Modulauswahl (FrmAuswahlModul) lässt ihre Liste füllen, gefiltert oder nicht, wie schreibeWerte.</summary>
+    Public Sub UpdateSelectedModule(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As FrmAuswahlModul.schreibeWerte)
+        Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, New UserAuswahlModul.schreibeWerte(AddressOf func.Invoke))
+    End Sub
+
     ''' <summary>Der Filter der Modulauswahl wird im Projekt gespeichert, wie userAuswahlModultyp_speicherPVModuleFilterInProjekt.</summary>
     Public Sub EinstellungenSpeichern(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal p_liste As Galnelio.PVGenerator.FilterPVModulListe)
         Me.userAuswahlModultyp_speicherPVModuleFilterInProjekt(sender, p_Filter, p_liste)

@@ -74,6 +74,18 @@ Namespace Galnelio.Controls.Quicktip
         End Sub
 
 
+        ''' <summary>
+        ''' Blendet den Quicktip von sender ein (p_anzeigen) oder aus, wie showSub/hideSub; ein
+        ''' eingeblendeter Quicktip zeigt kein eigenes Bild.
+        ''' </summary>
+        Public Shared Sub toogleSub(ByVal sender As Object, ByVal p_anzeigen As Boolean)
+            If p_anzeigen Then
+                showSub(sender, EventArgs.Empty, String.Empty)
+            Else
+                hideSub(sender, EventArgs.Empty)
+            End If
+        End Sub
+
     End Class
 
 End Namespace
