@@ -580,6 +580,18 @@ Partial Public Class FrmMain
     Public Event Datenbank_Eigenschaften_Aendern_Akku(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Event Datenbank_Eigenschaften_Aendern_Modulverteiler(ByVal sender As Object, ByVal e As System.EventArgs)
 
+    ''' <summary>Die Standortauswahl: der Inhaltsbereich, der die Standortliste in die Standortmaske setzt (setzeStandortListe).</summary>
+    Public ReadOnly Property Standortauswahl As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Trägt ein Objekt in den Statusmonitor ein, wie addMessage.</summary>
+    Public Sub fuegeStatusObjektHinzu(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        Me.addMessage(p_obj)
+    End Sub
+
     ''' <summary>Die Modulauswahl lässt ihre Liste füllen, wie schreibeWerte.</summary>
     Public Sub duplicateSelektor(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As UserAuswahlModul.schreibeWerte)
         Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, func)
