@@ -32,6 +32,14 @@ Namespace Galnelio.PVscout
         End Function
 
         ''' <summary>
+        ''' Ein Maß des Layouts (mm) in Zeichenkoordinaten, wie MillimeterInPixel: die Seite wird in
+        ''' Millimetern gezeichnet, Skaliere(1) ist also 1.
+        ''' </summary>
+        Private Function Skaliere(ByVal p_mm As Single) As Single
+            Return Me.MillimeterInPixel(p_mm)
+        End Function
+
+        ''' <summary>
         ''' Die ganze Seite in Millimetern (Breite und Höhe nach der Ausrichtung), wie PaperSize_mm.
         ''' </summary>
         Private Function getGesamtBreite() As Size
