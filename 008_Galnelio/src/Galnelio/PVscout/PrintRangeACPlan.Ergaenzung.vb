@@ -2,6 +2,9 @@ Namespace Galnelio.PVscout
 
     Partial Public Class PrintRangeACPlan
 
+        ''' <summary>Die Strichstärke (mm) der normalen Linien, wie beim Auslegungsdruck (m_penBlackAuslegungNormal, 0.25).</summary>
+        Private Const NORMAL_STROKE_WIDTH As Single = 0.25F
+
         ''' <summary>
         ''' Die Schriften des Plans, einmal angelegt und von allen Seiten geteilt (declareFonts und die
         ''' Beschriftung des AC-Anschlussplans nehmen sie), aus den get*-Funktionen der Schriften.
