@@ -22,6 +22,17 @@ Namespace Galnelio.Helper
         End Function
 
         ''' <summary>
+        ''' Wahr, wenn die Liste einen Wert enthält, der von p_wert höchstens um p_toleranz abweicht.
+        ''' </summary>
+        Public Function Contains(ByVal p_list As IEnumerable(Of Single), ByVal p_wert As Single, ByVal p_toleranz As Single) As Boolean
+            If p_list Is Nothing Then Return False
+            For Each eintrag As Single In p_list
+                If Math.Abs(eintrag - p_wert) <= p_toleranz Then Return True
+            Next
+            Return False
+        End Function
+
+        ''' <summary>
         ''' Sortiert die Zeilen einer ListView nach dem Text einer Spalte, auf- oder absteigend. Stehen
         ''' in beiden Zeilen Zahlen, wird nach ihrem Wert sortiert.
         ''' </summary>
