@@ -14,7 +14,7 @@ Partial Public Class UserGestellsystemIXRATEC
         ' sun angle. All later lookups then fall back to the first list entries.
         If gestellsystem Is Nothing Then
             gestellsystem = New PVscout.BaseGestellsystem.IXRATEC()
-            gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            gestellsystem.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         Dim flachdach As Boolean = False
@@ -27,7 +27,7 @@ Partial Public Class UserGestellsystemIXRATEC
             .cboKlemmsystemBezeichnung.Enabled = Not flachdach
 
             aufgestaendert = False
-            .Gestellsystemarten_Einlesen(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
+            .initGestellsystemTyp(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
 
             If gestellsystem.IstRelay Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
@@ -52,15 +52,15 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' Each list is refilled before the saved value is looked up, so the filling must come
             ' first.
-            .HakenEinlesen(dd.Dacheindeckung)
+            .initDachhaken(dd.Dacheindeckung)
 
-            If gestellsystem.Haken IsNot Nothing Then
+            If gestellsystem.Dachhaken IsNot Nothing Then
                 If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
                     For i1 = 0 To .cboKlemmsystemBezeichnung.Items.Count - 1
                         ' This list holds hooks, and the type check skips entries of any other
                         ' type before the cast.
                         If TypeOf .cboKlemmsystemBezeichnung.Items(i1) Is IXRATEC.Artikel.Haken Then
-                            If gestellsystem.Haken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
+                            If gestellsystem.Dachhaken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
                                 .cboKlemmsystemBezeichnung.SelectedIndex = i1
                                 Exit For
                             End If
@@ -77,12 +77,12 @@ Partial Public Class UserGestellsystemIXRATEC
                 End If
             End If
 
-            .Schienentypen_Einlesen()
+            .initSchienen()
 
-            If gestellsystem.Schiene IsNot Nothing Then
+            If gestellsystem.Modultraeger IsNot Nothing Then
                 If .cboSchienentyp.Items.Count > 0 Then
                     For i2 = 0 To .cboSchienentyp.Items.Count - 1
-                        If CType(.cboSchienentyp.Items(i2), IXRATEC.Typ.Schienentyp) = gestellsystem.Schiene Then
+                        If CType(.cboSchienentyp.Items(i2), IXRATEC.Typ.Schienentyp) = gestellsystem.Modultraeger Then
                             .cboSchienentyp.SelectedIndex = i2
                             Exit For
                         End If
@@ -97,12 +97,12 @@ Partial Public Class UserGestellsystemIXRATEC
             End If
 
             ' The clamp systems offered depend on the PV module chosen in the parent form.
-            .Klemmsysteme_Einlesen(CType(.ParentForm, FrmGestellsystem).PVModul)
+            .initKlemmen(CType(.ParentForm, FrmGestellsystem).PVModul)
 
-            If gestellsystem.Klemmsystem IsNot Nothing Then
+            If gestellsystem.Modulklemmen IsNot Nothing Then
                 If .cboKlemmsystem.Items.Count > 0 Then
                     For i3 = 0 To .cboKlemmsystem.Items.Count - 1
-                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Klemmsystem Then
+                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Modulklemmen Then
                             .cboKlemmsystem.SelectedIndex = i3
                             Exit For
                         End If
@@ -132,23 +132,23 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' An angle outside 1 to 90 counts as unset. It then falls back to the current
             ' drawing's rack angle, taken over only when above 1, and otherwise to
-            ' StandardNeigungswinkel.
-            If gestellsystem.Winkel < 1 Or gestellsystem.Winkel > 90 Then
+            ' the project's standard sun angle (getSonnenEinfallsWinkel_grad).
+            If gestellsystem.SonnenEinfallwinkel_grad < 1 Or gestellsystem.SonnenEinfallwinkel_grad > 90 Then
                 Try
                     If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
-                        If getAktuellesDach().Gestellsystem.Winkel > 1 Then
-                            CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = getAktuellesDach().Gestellsystem.Winkel
+                        If getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                            CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                             ' Leaves the whole method, which is safe only while the angle stays
                             ' the last step.
                             Exit Sub
                         End If
                     End If
-                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = StandardNeigungswinkel
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 Catch ex As Exception
-                    CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = CDec("")
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
                 End Try
             Else
-                CType(.ParentForm, FrmGestellsystem).nudNeigungswinkel.Value = gestellsystem.Winkel
+                CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = gestellsystem.SonnenEinfallwinkel_grad
             End If
         End With
     End Sub

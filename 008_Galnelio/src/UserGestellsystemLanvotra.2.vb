@@ -25,7 +25,7 @@ Partial Public Class UserGestellsystemLanvotra
         ' kein Gestellsystem übergeben -> neues anlegen
         If g Is Nothing Then
             g = New PVscout.BaseGestellsystem.Lanvotra()
-            g.Neigung = p_SonnenEinfallwinkelGrad
+            g.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         ' Dachart checken ...
@@ -46,11 +46,11 @@ Partial Public Class UserGestellsystemLanvotra
 
         ' Systemvariante
         If g.IstEinlagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG.ToString()
         ElseIf g.IstZweilagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG.ToString()
         ElseIf g.IstPlan Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN
+            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN.ToString()
             istPlan = True
         Else
             ' No known variant, so the first entry is shown.
@@ -61,10 +61,10 @@ Partial Public Class UserGestellsystemLanvotra
         Me.SystemAnzeigeAnpassen(daten.Dacheindeckung, istPlan)
 
         ' Haken ...
-        If g.Haken IsNot Nothing Then
+        If g.Dachhaken IsNot Nothing Then
             If Me.cmbHaken.Items.Count > 0 Then
                 For i As Integer = 0 To Me.cmbHaken.Items.Count - 1
-                    If g.Haken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
+                    If g.Dachhaken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
                         Me.cmbHaken.SelectedIndex = i
                         Exit For
                     End If
@@ -116,10 +116,10 @@ Partial Public Class UserGestellsystemLanvotra
         Me.SetPVModul(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul)
 
         ' Klemmen
-        If g.Klemmsystem IsNot Nothing Then
+        If g.Modulklemmen IsNot Nothing Then
             If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
                 For i As Integer = 0 To Me.cmbKlemmenEinlagig.Items.Count - 1
-                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Klemmsystem) Then
+                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Modulklemmen) Then
                         Me.cmbKlemmenEinlagig.SelectedIndex = i
                         Exit For
                     End If
@@ -173,26 +173,26 @@ Partial Public Class UserGestellsystemLanvotra
         End If
 
         ' Neigung
-        If g.Neigung < 1 Or g.Neigung > 90 Then
+        If g.SonnenEinfallwinkel_grad < 1 Or g.SonnenEinfallwinkel_grad > 90 Then
 
             Try
 
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing Then
-                    If getAktuellesDach().Gestellsystem.Neigung > 1 Then
-                        DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(getAktuellesDach().Gestellsystem.Neigung)
+                    If getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                        DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(getAktuellesDach().Gestellsystem.NeigungWinkel_Grad)
                         ' Leaving here skips nothing, since the tilt is the last step.
                         Exit Sub
                     End If
                 End If
 
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(StandardNeigung)
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
 
             Catch ex As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec("")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
 
         Else
-            DirectCast(Me.ParentForm, FrmGestellsystem).NumericUpDownNeigung.Value = CDec(g.Neigung)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(g.SonnenEinfallwinkel_grad)
         End If
 
     End Sub

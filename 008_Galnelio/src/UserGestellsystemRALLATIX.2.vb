@@ -22,7 +22,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
         ' The combos must be filled before the matching loops below. Otherwise the stored
         ' selections find no items and fall back to the first entry.
-        initDacheindeckung(Daten.Dacheindeckung)
+        initDacheindeckung()
 
         ' A Nothing or foreign system type is replaced by a fresh default. Its tilt is seeded from
         ' the sun incidence angle.
@@ -61,7 +61,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG
 
-        ElseIf gs.IstEinlegesystem Then
+        ElseIf gs.istEinlege Then
 
             comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE
 
@@ -72,7 +72,7 @@ Partial Public Class UserGestellsystemRALLATIX
         End If
 
 
-        If gs.Dachbefestigung IsNot Nothing Then
+        If gs.Dachhaken IsNot Nothing Then
 
             If comboBoxBefestigungSchraubenlaenge.Items.Count > 0 Then
 
@@ -80,7 +80,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
                     ' The fastener is matched with Equals against each item, and the first match
                     ' wins.
-                    If gs.Dachbefestigung.Equals(CType(comboBoxBefestigungSchraubenlaenge.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
+                    If gs.Dachhaken.Equals(CType(comboBoxBefestigungSchraubenlaenge.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
 
                         comboBoxBefestigungSchraubenlaenge.SelectedIndex = z1
 
@@ -170,15 +170,15 @@ Partial Public Class UserGestellsystemRALLATIX
 
 
         ' The clamp list depends on the project's PV module, so it is refilled before matching.
-        initKlemmsystem(Parent.PVModul)
+        initKlemmen(Parent.PVModul)
 
-        If gs.TypKlemmsystem IsNot Nothing Then
+        If gs.Klemmsystem IsNot Nothing Then
 
             If comboBox_Klempe.Items.Count > 0 Then
 
                 For z4 = 0 To comboBox_Klempe.Items.Count - 1
 
-                    If DirectCast(Me.comboBox_Klempe.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.TypKlemmsystem Then
+                    If DirectCast(Me.comboBox_Klempe.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.Klemmsystem Then
 
                         Me.comboBox_Klempe.SelectedIndex = z4
 
@@ -210,25 +210,25 @@ Partial Public Class UserGestellsystemRALLATIX
 
             Try
 
-                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.Anstellwinkel > 1 Then
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
 
-                    Parent.nudAnstellwinkel.Value = getAktuellesDach().Gestellsystem.Anstellwinkel
+                    Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
 
                 Else
 
-                    Parent.nudAnstellwinkel.Value = StandardAnstellwinkel()
+                    Parent.numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
 
                 End If
 
             Catch ex As Exception
 
-                Parent.nudAnstellwinkel.Value = CDec("")
+                Parent.numSonnenEinfallwinkel_grad.Value = CDec("")
 
             End Try
 
         Else
 
-            Parent.nudAnstellwinkel.Value = gs.Anstellwinkel_grad
+            Parent.numSonnenEinfallwinkel_grad.Value = gs.Anstellwinkel_grad
 
         End If
 
@@ -306,7 +306,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             If comboBox_Klempe.SelectedIndex <> -1 Then
 
-                gs.TypKlemmsystem = DirectCast(comboBox_Klempe.SelectedItem, RALLATIX.Typ.Klemmsystem)
+                gs.Klemmsystem = DirectCast(comboBox_Klempe.SelectedItem, RALLATIX.Typ.Klemmsystem)
 
             End If
 
@@ -318,12 +318,12 @@ Partial Public Class UserGestellsystemRALLATIX
 
             End If
 
-            If Parent.nudAnstellwinkel.Enabled Then
+            If Parent.numSonnenEinfallwinkel_grad.Enabled Then
 
                 ' CInt rounds half to even, so 30.5 becomes 30 and 31.5 becomes 32. The angle is
                 ' only taken while the control is enabled; otherwise the default from the new
                 ' system stays.
-                gs.Anstellwinkel_grad = CInt(Parent.nudAnstellwinkel.Value)
+                gs.Anstellwinkel_grad = CInt(Parent.numSonnenEinfallwinkel_grad.Value)
 
             End If
 
@@ -392,7 +392,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
     End Sub
 
-    Public ReadOnly Property TraegerProfilArtMt As RALLATIX.Typ.Schienentyp Implements Galnelio.IUserGestellsystemTyp.TraegerProfilArtMt
+    Public ReadOnly Property TraegerProfilArtMt As RALLATIX.Typ.Schienentyp
 
         Get
 
@@ -405,7 +405,7 @@ Partial Public Class UserGestellsystemRALLATIX
         End Get
 
     End Property
-    Public ReadOnly Property TraegerProfilArtGt As RALLATIX.Typ.Schienentyp Implements Galnelio.IUserGestellsystemTyp.TraegerProfilArtGt
+    Public ReadOnly Property TraegerProfilArtGt As RALLATIX.Typ.Schienentyp
 
         Get
 

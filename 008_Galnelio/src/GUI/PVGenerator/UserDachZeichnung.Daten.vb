@@ -10,5 +10,46 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die Daten der Dachzeichnung, unter dem Namen, mit dem die Dachobjekt- und Statikteile der
+    ''' Ansicht sie lesen (DatenDachzeichnung).
+    ''' </summary>
+    Private ReadOnly Property PDatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return Me.DatenDachzeichnung
+        End Get
+    End Property
+
+    ''' <summary>Merkt im Projekt, dass es seit dem letzten Speichern geändert wurde (Module in der Zeichnung gesetzt oder entfernt).</summary>
+    Private Sub setzeProjektGeaendert()
+        Global.ModPVscout.g_projekt.Geaendert = True
+    End Sub
+
+    ''' <summary>So viele Schritte halten die Listen zum Rückgängigmachen und Wiederholen höchstens (Verlauf.MaxSchritte).</summary>
+    Private ReadOnly Property CMaxZurueckSchritte As Integer
+        Get
+            Return Galnelio.Dachzeichnung.Data.Verlauf.MaxSchritte
+        End Get
+    End Property
+
+    ''' <summary>Der älteste Schritt steht vorn in den Verlaufslisten (neue werden angehängt).</summary>
+    Private ReadOnly Property IndexErsterSchritt As Integer
+        Get
+            Return 0
+        End Get
+    End Property
+
+    ''' <summary>Die ID des Daches dieser Ansicht, mit der jeder Verlaufsschritt gekennzeichnet wird.</summary>
+    Private ReadOnly Property CurrentRoofID As Integer
+        Get
+            Return Me.Roof1.ID
+        End Get
+    End Property
+
+    ''' <summary>Stellt das Dach so her, wie der Verlaufsschritt es gespeichert hat.</summary>
+    Private Sub ladeVerlauf(ByVal p_Verlauf As Galnelio.Dachzeichnung.Data.Verlauf)
+        Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
+    End Sub
+
 End Class
 End Namespace

@@ -26,6 +26,18 @@ Partial Public Class FlexSuedAufstaenderung
         Me.berechneBallast()
     End Sub
 
+    ''' <summary>
+    ''' A ballasted rack has no roof hooks and its rails are not extended, as in the east-west
+    ''' Flex field.
+    ''' </summary>
+    Protected Overrides Function getHakenProQmTheoretisch() As Double
+        Return 0
+    End Function
+
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
+
+    End Sub
+
 #Region "Windlastberechnungen"
 
     Private m_DIN_EN1991_1_4_DE As DIN_EN1991_1_4_DE
@@ -175,9 +187,9 @@ Partial Public Class FlexSuedAufstaenderung
                         If schluesseReihe = 0 OrElse schluesseReihe = 1 Then
                             keyIndex.Reihe = Renvotro.Gestellsystem.Ballastberechnung.Reihe.ErsteUndZweiteNordreihe
                             '0,00 m - 3,00 m
-                            If IstImBereich(0.0, 3.0, j) Then
+                            If HelperMathe.liegtZwischen(0.0, 3.0, j) Then
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
-                            ElseIf IstImBereich(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
+                            ElseIf HelperMathe.liegtZwischen(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
                             Else
                                 keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
@@ -192,9 +204,9 @@ Partial Public Class FlexSuedAufstaenderung
                         ' maxModuleProReihe.
                         keyIndex.Reihe = Renvotro.Gestellsystem.Ballastberechnung.Reihe.ErsteUndZweiteNordreihe
                         '0,00 m - 3,00 m
-                        If IstImBereich(0.0, 3.0, j) Then
+                        If HelperMathe.liegtZwischen(0.0, 3.0, j) Then
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
-                        ElseIf IstImBereich(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
+                        ElseIf HelperMathe.liegtZwischen(aktuelleReihe.Count - 4, aktuelleReihe.Count - 1, j) Then
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
                         Else
                             keyIndex.Modul = Renvotro.Gestellsystem.Ballastberechnung.Modul.ErstesBisViertesModul
@@ -223,12 +235,12 @@ Partial Public Class FlexSuedAufstaenderung
                 Dim ballast As PVscout.Gestellsystem.Renvotro.Ballastierung = New PVscout.Gestellsystem.Renvotro.Ballastierung()
                 ' Math.Round uses banker's rounding by default, so 12.34 becomes 12.3 and 12.25
                 ' becomes 12.2.
-                ballast.BerechneterBallastWert = Math.Round(modulBallast, 1)
+                ballast.Ballast_kg = Math.Round(modulBallast, 1)
                 ballast.Einbauort = Me.BallastEinzelmodulNachEinbauort(keyIndex)
 
                 ' Each call gives every module a new Ballastierung and replaces any ballast it
                 ' held before.
-                aktuellesModul.Ballast = ballast
+                aktuellesModul.Ballastierung = ballast
             Next
         Next
 

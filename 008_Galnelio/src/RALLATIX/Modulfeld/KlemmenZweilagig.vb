@@ -39,7 +39,7 @@ Namespace RALLATIX.Modulfeld
                     'keine Dachkonstruktion -> keine Elemente erzeugen
                     For Each M As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
                         'Module als fehlerhaft markieren
-                        M.Fehlerhaft = True
+                        M.HasError = True
                     Next
                 End If
             Catch ex As Exception
@@ -56,8 +56,8 @@ Namespace RALLATIX.Modulfeld
             r_roofElemente.ListeSchienen.AddRange(GrundSchienen)
             r_roofElemente.RafterPoints.AddRange(BefestigungsPunkte)
 
-            r_bedarfsListe.Haken += Anzahl100Befestigungen
-            r_bedarfsListe.EndKlamme += anzahlEndklemmen
+            r_bedarfsListe.AnzahlBefestigungsmittel_St += Anzahl100Befestigungen
+            r_bedarfsListe.AnzahlEndklemmen_St += anzahlEndklemmen
             r_bedarfsListe.EndKlamme110 += anzahlEndklemmen110
             r_bedarfsListe.Klammerstücke += Anzahl100Klammerstücke
         End Sub
@@ -125,8 +125,8 @@ Namespace RALLATIX.Modulfeld
             For Each modul_ As Galnelio.Dachzeichnung.Controls.PVModul In modulReiheKlemme
                 ' Each row module is looked up again by ID in this field, so the checks and flag
                 ' changes act on this field's own module instances.
-                r_modul = DirectCast(getModulNachId(modul_.ID), Galnelio.Dachzeichnung.Controls.PVModul)
-                If mussVerlaengertWerden(r_modul, p_Richtung) Then
+                r_modul = DirectCast(getModul(modul_.ID), Galnelio.Dachzeichnung.Controls.PVModul)
+                If istModulRelevantZumVerlaengern(r_modul, p_Richtung) Then
                     listeVerlaengern.Add(r_modul)
                 End If
             Next
@@ -148,7 +148,7 @@ Namespace RALLATIX.Modulfeld
 
             'verlängerte Module sind nicht mehr fehlerhaft
             For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
-                X_.Fehlerhaft = False
+                X_.HasError = False
             Next
 
             ' The rails may have changed, so the fixing points are discarded and rebuilt from

@@ -118,7 +118,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
         End Get
     End Property
 
-    Public ReadOnly Property EndklemmAbstand_m() As Decimal
+    Public ReadOnly Property EndklemmAbstand_m() As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.EndklemmAbstand_m
         Get
             If getEndKlemme(Modul, True) Is Nothing Then
                 Return c_ENDKLEMMABSTAND_M
@@ -158,7 +158,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
     End Property
     
 
-    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal
+    Public ReadOnly Property MaximalerBefestigungsMittelabstandErsteDimension_m(ByVal p_Hochkant As Boolean) As Decimal Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m
 
         Get
             Dim maxDKAbstand As Decimal
@@ -278,7 +278,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
             Case "schienentyp"
 
                 ' Type
-                Dim schienentypName As String = p_reader.GetAttribute(Renvotro.Properties.Resources.xml_Type)
+                Dim schienentypName As String = p_reader.GetAttribute("Type")
                 ' WriteXml stores the assembly-qualified name, so the type can be resolved from
                 ' any loaded assembly. An unresolvable name gives Nothing, which fails the check
                 ' below and throws.
@@ -328,7 +328,7 @@ Partial Public Class EinlagigesKlemmsystemChronos
             writer.WriteStartElement("schienentyp")
 
             ' Schienentyp -> Type
-            writer.WriteAttributeString(Renvotro.Properties.Resources.xml_Type, Schienentyp.GetType.AssemblyQualifiedName)
+            writer.WriteAttributeString("Type", Schienentyp.GetType.AssemblyQualifiedName)
 
             ' Schienentyp
             Schienentyp.WriteXml(writer)
