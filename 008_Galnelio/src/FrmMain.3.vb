@@ -50,7 +50,7 @@ Partial Public Class FrmMain
         If strArray Is Nothing OrElse strArray.GetLength(0) <= 0 Then Exit Sub
         ' Only the first dropped path is used; it passes when the extension text appears anywhere
         ' in the path, with case-sensitive matching.
-        If strArray(0).IndexOf(IBlf_File.Dateiendung) = -1 Then Exit Sub
+        If strArray(0).IndexOf(ApplicationFileInfo.Dateiendung) = -1 Then Exit Sub
         If Me.ImportGesperrt() Then Exit Sub
 
         Me.ImportDragDrop(strArray(0))

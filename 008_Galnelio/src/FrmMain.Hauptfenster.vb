@@ -580,6 +580,20 @@ Partial Public Class FrmMain
     Public Event Datenbank_Eigenschaften_Aendern_Akku(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Event Datenbank_Eigenschaften_Aendern_Modulverteiler(ByVal sender As Object, ByVal e As System.EventArgs)
 
+    ''' <summary>
+    ''' Darf keine hineingezogene Projektdatei geöffnet werden? Wie beim Öffnen aus dem
+    ''' Projektverlauf: wahr, wenn der Anwender die Frage nach dem Speichern des offenen Projekts
+    ''' abbricht (AnfrageSpeichern).
+    ''' </summary>
+    Private Function ImportGesperrt() As Boolean
+        Return Me.AnfrageSpeichern()
+    End Function
+
+    ''' <summary>Öffnet die hineingezogene Projektdatei p_datei, wie das Öffnen aus dem Projektverlauf.</summary>
+    Private Sub ImportDragDrop(ByVal p_datei As String)
+        ModPVscout.LoadProject(p_datei, False)
+    End Sub
+
     ''' <summary>Die Standortauswahl: der Inhaltsbereich, der die Standortliste in die Standortmaske setzt (setzeStandortListe).</summary>
     Public ReadOnly Property Standortauswahl As Galnelio.Controls.Navigation.UserMainFrame
         Get
