@@ -125,6 +125,114 @@ Partial Public Class PrintRangeDachzeichnung
         Next
     End Sub
 
+    ''' <summary>
+    ''' Die Farben der Zeichnungsteile im Ausdruck (Farbe_*) und im Schwarzweißdruck (FarbeSW_*): die
+    ''' Druckfarben der Dachzeichnung aus Style.Color.Roof (ihr Farb- und ihr S/W-Satz).
+    ''' </summary>
+    Private Shared Function Farbe_Sparren() As Color
+        Return Global.Style.Color.Roof.getRoofRafterBackColor()
+    End Function
+
+    Private Shared Function Farbe_FlachdachRand() As Color
+        Return Global.Style.Color.Roof.getFlatroofBorderColor()
+    End Function
+
+    Private Shared Function Farbe_ModulFeld() As Color
+        Return Global.Style.Color.Roof.getRoofModulFeldBackColor()
+    End Function
+
+    Private Shared Function Farbe_ModulRand() As Color
+        Return Global.Style.Color.Roof.getRoofModulBorderColor()
+    End Function
+
+    Private Shared Function Farbe_Modul() As Color
+        Return Global.Style.Color.Roof.getRoofModulBackColor()
+    End Function
+
+    Private Shared Function Farbe_Stoerobjekt() As Color
+        Return Global.Style.Color.Roof.getRoofDisturbBackColor()
+    End Function
+
+    Private Shared Function Farbe_StoerobjektRand() As Color
+        Return Global.Style.Color.Roof.getRoofDisturbBorderColor()
+    End Function
+
+    Private Shared Function Farbe_DachhakenpositionGesetzt() As Color
+        Return Global.Style.Color.Roof.getRoofDachhackenBackColor()
+    End Function
+
+    Private Shared Function Farbe_Schiene() As Color
+        Return Global.Style.Color.Roof.getRoofSchieneBackColor()
+    End Function
+
+    Private Shared Function Farbe_SchieneRand() As Color
+        Return Global.Style.Color.Roof.getRoofSchieneRandBorderColor()
+    End Function
+
+    Private Shared Function Farbe_QuerSchiene() As Color
+        Return Global.Style.Color.Roof.getRoofQuerSchieneColor()
+    End Function
+
+    Private Shared Function Farbe_QuerSchieneRand() As Color
+        Return Global.Style.Color.Roof.getRoofQuerSchieneRandColor()
+    End Function
+
+    Private Shared Function FarbeSW_DachSchraeg() As Color
+        Return Global.Style.Color.Roof.getRoofBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_DachRand() As Color
+        Return Global.Style.Color.Roof.getRoofBorderColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_Sparren() As Color
+        Return Global.Style.Color.Roof.getRoofSparenBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_Pfetten() As Color
+        Return Global.Style.Color.Roof.getRoofRafterBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_ModulFeld() As Color
+        Return Global.Style.Color.Roof.getRoofModulFeldBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_ModulRand() As Color
+        Return Global.Style.Color.Roof.getRoofModulBorderColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_Modul() As Color
+        Return Global.Style.Color.Roof.getRoofModulBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_Stoerobjekt() As Color
+        Return Global.Style.Color.Roof.getRoofDisturbBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_StoerobjektRand() As Color
+        Return Global.Style.Color.Roof.getRoofDisturbBorderColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_DachhakenpositionGesetzt() As Color
+        Return Global.Style.Color.Roof.getRoofDachhackenBackColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_Schiene() As Color
+        Return Global.Style.Color.Roof.getRoofSchieneColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_SchieneRand() As Color
+        Return Global.Style.Color.Roof.getRoofSchieneRandColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_QuerSchiene() As Color
+        Return Global.Style.Color.Roof.getRoofQuerSchieneColorSW()
+    End Function
+
+    Private Shared Function FarbeSW_QuerSchieneRand() As Color
+        Return Global.Style.Color.Roof.getRoofQuerSchieneRandBorderColorSW()
+    End Function
+
 End Class
 
 End Namespace
