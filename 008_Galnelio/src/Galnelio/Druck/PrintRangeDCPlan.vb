@@ -216,7 +216,7 @@ Namespace Galnelio.PVscout
                     ElseIf currentYPositionImZielRechteck = 0 Then
                         ' The first slot, which in the other branch holds the first pair, is taken
                         ' by the gap marker spanning two pair heights.
-                        zeichneAuslassungszeichen(m_HightStraengeMitYSS1 * 2, m_XPosStaenge + m_WidthStaenge / 2, m_XposMitteBezugsRechteck)
+                        ZeichenDreiPunkte(m_HightStraengeMitYSS1 * 2, m_XPosStaenge + m_WidthStaenge / 2, m_XposMitteBezugsRechteck)
                     End If
                 Next
 

@@ -215,7 +215,7 @@ Partial Public Class PrintRangeDCPlan
         p_Bezugsrechteck = p_printingArea
 
         'Hier wird die verschaltung gezeichnet
-        Me.druckeVerschaltung(p_printingArea)
+        Me.druckeDCAnschlussplan(p_printingArea)
 
         'Return value 
         Return True
@@ -231,7 +231,7 @@ Partial Public Class PrintRangeDCPlan
         Dim m_DachInfo As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
         Dim Dachzeichnung As Global.PVscout.Dachzeichnung.DatenDachzeichnung
 
-        p_printingArea = DCPlanDruckeKopfzeile(p_printingArea)
+        p_printingArea = DCPlanDruckeUeberschrift(p_printingArea)
 
         m_DictUnterschiedlichePVModule = New Dictionary(Of IPVModul, Integer)
 
