@@ -206,7 +206,7 @@ Partial Public Class PrintRangeDachzeichnung
                 ' quarter of the page but still receives the full p_printingArea. Example: a width
                 ' of 800 leaves 600 for the sketch.
                 rectArea.Width = rectArea.Width - rectArea.Width / 4
-                drucke_Dachzeichnung_GarlerenLegende(p_printingArea, p_DDZ, p_Dachseite)
+                doPrintLegendeWelvotia(p_printingArea, p_DDZ, p_Dachseite)
             End If
             abstandKontur = abstandBemassung
             ' Large dimension spacing replaces the computed margin with a fixed 15, however many
@@ -233,13 +233,13 @@ Partial Public Class PrintRangeDachzeichnung
                     rectArea.Width = rectArea.Width - rectArea.Width / 4
                     ' The legend shows ballast against uplift only when that page flag is set and
                     ' the hook-grid flag is not.
-                    drucke_Dachzeichnung_BallastLegende(p_printingArea, p_DDZ, m_SeiteDachBallastgegenAbheben AndAlso Not m_SeiteDachhakenrasterDrucken)
+                    doPrintLegende(p_printingArea, p_DDZ, m_SeiteDachBallastgegenAbheben AndAlso Not m_SeiteDachhakenrasterDrucken)
                 ElseIf p_Dachseite = DachSeite.StrangverschaltungVerkabelung Then
                     rectArea.Width = rectArea.Width - rectArea.Width / 4
-                    drucke_Dachzeichnung_VerkabelungLegende(p_printingArea, p_DDZ)
+                    doPrintLegendeStrangverschaltung(p_printingArea, p_DDZ)
                 ElseIf p_Dachseite = DachSeite.Dachhakenraster Then
                     rectArea.Width = rectArea.Width - rectArea.Width / 4
-                    drucke_Dachzeichnung_BallastLegende(p_printingArea, p_DDZ, m_SeiteDachBallastgegenAbheben AndAlso Not m_SeiteDachhakenrasterDrucken)
+                    doPrintLegende(p_printingArea, p_DDZ, m_SeiteDachBallastgegenAbheben AndAlso Not m_SeiteDachhakenrasterDrucken)
                 End If
             End If
 
@@ -247,7 +247,7 @@ Partial Public Class PrintRangeDachzeichnung
             ' 800 becomes 600, then 450.
             If TypeOf p_DDZ.Gestell Is Global.PVscout.Gestellsystem.Welvotia.Garleren AndAlso p_Dachseite = DachSeite.Dachhakenraster Then
                 rectArea.Width = rectArea.Width - rectArea.Width / 4
-                drucke_Dachzeichnung_GarlerenLegende(p_printingArea, p_DDZ, p_Dachseite)
+                doPrintLegendeWelvotia(p_printingArea, p_DDZ, p_Dachseite)
             End If
 
             ' Flat roofs and façades share the flat-roof fill; every other roof uses the
@@ -457,7 +457,7 @@ Partial Public Class PrintRangeDachzeichnung
                     If m_SeiteDachhakenrasterDrucken Then
                         drucke_Dachzeichnung_Befestigungspunkte(ptOffset, ExportPointArray, printingFactor, CType(p_DDZ, DatenDachzeichnung))
                     ElseIf m_SeiteDachBallastgegenAbheben Then
-                        drucke_Dachzeichnung_BallastpunkteObrotor(ptOffset, ExportPointArray, printingFactor, CType(p_DDZ, DatenDachzeichnung))
+                        drucke_Dachzeichnung_BallastGewichtGegenAbheben(ptOffset, ExportPointArray, printingFactor, CType(p_DDZ, DatenDachzeichnung))
                     End If
                 End If
 
@@ -494,9 +494,9 @@ Partial Public Class PrintRangeDachzeichnung
 
                 If p_Dachseite = DachSeite.BemassungAussenabmessungen Then
                     ' Only the outer-dimension page passes True to the footer.
-                    drucke_Dachzeichnung_DachhakenFusszeile(p_printingArea, True)
+                    ZusammenfassungDruckeFusszeile(p_printingArea, True)
                 Else
-                    drucke_Dachzeichnung_DachhakenFusszeile(p_printingArea, False)
+                    ZusammenfassungDruckeFusszeile(p_printingArea, False)
                 End If
 
             Case DachSeite.Gesamtansicht
