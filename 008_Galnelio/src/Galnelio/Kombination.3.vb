@@ -77,8 +77,8 @@ Partial Public Class Kombination
             End If
 
             If m_arrVerschaltungen(index).Strang.StringKabelStrecken IsNot Nothing Then
-                For Each strecke As Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Strang.StringKabelStrecken.Items
-                    For Each kabel As PVscout.Artikel.KabelStrecke In strecke.Strecken
+                For Each strecke As Global.Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Strang.StringKabelStrecken.Items
+                    For Each kabel As Global.PVscout.Artikel.KabelStrecke In strecke.Strecken
                         If kabel.Typ = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             ' A connection lead is booked once per string, at its own length.
                             addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString, kabel.Laenge, kabel, akkumulatoren), True)
@@ -112,7 +112,7 @@ Partial Public Class Kombination
             calcbuchsenundSteckerAlvavel()
 
             If m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList IsNot Nothing Then
-                For Each buchse As Datentypen.SteckerBuchse In m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items
+                For Each buchse As Global.Datentypen.SteckerBuchse In m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Buchse, akkumulatoren), True)
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Stecker, akkumulatoren), True)
                 Next
@@ -138,22 +138,22 @@ Partial Public Class Kombination
     Private Sub calcbuchsenundSteckerAlvavel()
         For Each aktVerschaltung As Verschaltung In Verschaltungen
             If aktVerschaltung.Strang.StringKabelStrecken IsNot Nothing Then
-                For Each kabel As Datentypen.KabelStreckeListe In aktVerschaltung.Strang.StringKabelStrecken.Items
+                For Each kabel As Global.Datentypen.KabelStreckeListe In aktVerschaltung.Strang.StringKabelStrecken.Items
                     'll MPPBuchse
                     Dim buchse1 As Galnelio.Artikel.Verbindung
                     'll MPPStecker
                     Dim buchse2 As Galnelio.Artikel.Verbindung
 
-                    Dim buchse As Datentypen.SteckerBuchse
+                    Dim buchse As Global.Datentypen.SteckerBuchse
 
                     buchse2 = New Artikel.Verbindung(Galnelio.Typ.Anschluss.MC4, Galnelio.Typ.Stecker.STECKER)
                     buchse1 = New Artikel.Verbindung(Galnelio.Typ.Anschluss.MC4, Galnelio.Typ.Stecker.BUCHSE)
                     If buchse2 IsNot Nothing AndAlso buchse1 IsNot Nothing Then
                         ' Each cable run needs a plug and a socket at both ends. So 3 runs give a
                         ' count of 6 pairs.
-                        buchse = New Datentypen.SteckerBuchse(buchse1, buchse2, kabel.PolX, kabel.Strecken.GetLength(0) * 2)
+                        buchse = New Global.Datentypen.SteckerBuchse(buchse1, buchse2, kabel.PolX, kabel.Strecken.GetLength(0) * 2)
                         If aktVerschaltung.Strang.KabelStreckeSteckerList Is Nothing Then
-                            aktVerschaltung.Strang.KabelStreckeSteckerList = New Datentypen.SteckerBuchseListe
+                            aktVerschaltung.Strang.KabelStreckeSteckerList = New Global.Datentypen.SteckerBuchseListe
                         End If
                         aktVerschaltung.Strang.KabelStreckeSteckerList.add(buchse)
                     End If

@@ -61,8 +61,8 @@ Namespace Galnelio
             Return Not (ver.Wechselrichter Is Nothing)
         End Function
 
-        Private Shared Function Wechselrichter(ByVal ver As Verschaltung) As PVscout.Artikel.Wechselrichter
-            Return CType(ver.Wechselrichter.Clone(), PVscout.Artikel.Wechselrichter)
+        Private Shared Function Wechselrichter(ByVal ver As Verschaltung) As Global.PVscout.Artikel.Wechselrichter
+            Return CType(ver.Wechselrichter.Clone(), Global.PVscout.Artikel.Wechselrichter)
         End Function
 
         Public Sub KorregiereAnschlussklemmenMitMPPT()
