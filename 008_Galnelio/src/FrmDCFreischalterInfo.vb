@@ -13,21 +13,21 @@ Public Class FrmDCFreischalterInfo
         InitializeComponent()
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        Me.labDCFtypWert.Text = verschaltung.DCFreischalterStufe.Freischalter.Artikel.Beschreibung1
-        Me.labDCFherstellerWert.Text = verschaltung.DCFreischalterStufe.Freischalter.Artikel.Hersteller
+        Me.labDCFtypWert.Text = verschaltung.DCFreischalterStufe.Artikel.getBeschreibung1()
+        Me.labDCFherstellerWert.Text = verschaltung.DCFreischalterStufe.Artikel.Hersteller
 
         ' Substring(8, 4) needs at least 12 characters, so descriptions of 12 characters or fewer
         ' keep their text unchanged.
-        If verschaltung.DCFreischalterStufe.Freischalter.Artikel.getBeschreibung1.Length > 12 Then
+        If verschaltung.DCFreischalterStufe.Artikel.getBeschreibung1.Length > 12 Then
             ' The result is the first 9 characters, a name, then Beschreibung1 from index 8
             ' onward.
             If Me.labDCFtypWert.Text.Substring(8, 4) = "VOMA" Then
                 Me.labDCFtypWert.Text = Me.labDCFtypWert.Text.Substring(0, 9) & " Vomazzon"
-                Me.labDCFtypWert.Text = String.Concat(Me.labDCFtypWert.Text, verschaltung.DCFreischalterStufe.Freischalter.Artikel.Beschreibung1.Remove(0, 8))
+                Me.labDCFtypWert.Text = String.Concat(Me.labDCFtypWert.Text, verschaltung.DCFreischalterStufe.Artikel.getBeschreibung1().Remove(0, 8))
             End If
             If Me.labDCFtypWert.Text.Substring(8, 4) = "OPAL" Then
                 Me.labDCFtypWert.Text = Me.labDCFtypWert.Text.Substring(0, 9) & " Opalec"
-                Me.labDCFtypWert.Text = String.Concat(Me.labDCFtypWert.Text, verschaltung.DCFreischalterStufe.Freischalter.Artikel.Beschreibung1.Remove(0, 8))
+                Me.labDCFtypWert.Text = String.Concat(Me.labDCFtypWert.Text, verschaltung.DCFreischalterStufe.Artikel.getBeschreibung1().Remove(0, 8))
             End If
         End If
 
@@ -40,7 +40,7 @@ Public Class FrmDCFreischalterInfo
 
         ' If no type matches, TextKeyValue keeps its designer value of Nothing.
         For Each anschlusstyp As Typ.Base In Anschluss.getAnschlusstypen
-            If Typ.Base.Equals(anschlusstyp, verschaltung.DCFreischalterStufe.Freischalter.DCAnschlussTyp) Then
+            If Typ.Base.Equals(anschlusstyp, verschaltung.DCFreischalterStufe.Freischalter.DCAnschluss) Then
                 Me.labDCAnschlussTyp.TextKeyValue = anschlusstyp.ToString
                 Exit For
             End If
