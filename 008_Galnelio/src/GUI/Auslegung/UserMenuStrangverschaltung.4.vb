@@ -183,8 +183,8 @@ Partial Public Class UserMenuStrangverschaltung
 
         ' While the module grid is visible, the history items keep their current Enabled state.
         If Not p_modulrasterSichtbar Then
-            Me.menuItemHistoryBack.Enabled = p_menuItemHistoryBack_Enabled
-            Me.menuItemHistoryPre.Enabled = p_menuItemHistoryPre_Enabled
+            Me.menuItemZurueck.Enabled = p_menuItemHistoryBack_Enabled
+            Me.menuItemVorwaerts.Enabled = p_menuItemHistoryPre_Enabled
 
         End If
 
