@@ -16,7 +16,7 @@ Partial Public Class UserACAnschlussplan
         Me.setLanguageDC()
     End Sub
 
-    Public Function showMenuItemMehrereDaecher() As Boolean
+    Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
         Return False
 
     End Function
@@ -34,7 +34,7 @@ Partial Public Class UserACAnschlussplan
     End Sub
 
 
-    Public Overridable Sub setAktiv() Implements Galnelio.Controls.IReloadable.setAktiv
+    Public Overridable Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
 
         Me.BringToFront()
         ' The handler gets schreibeWerteAufGui as a callback to fill the controls; with no
@@ -190,7 +190,7 @@ Partial Public Class UserACAnschlussplan
     End Sub
 
 
-    Public Overridable Sub setDeaktiv() Implements Galnelio.Controls.IReloadable.setDeaktiv
+    Public Overridable Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
         Me.Active = False
     End Sub
 
@@ -198,7 +198,7 @@ Partial Public Class UserACAnschlussplan
         Return True
     End Function
 
-    Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IMessage.getDescription
+    Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
         Return Galnelio.Controls.StatusMonitor.Message.DESCAUSLEGUNGACPLAN
     End Function
 
