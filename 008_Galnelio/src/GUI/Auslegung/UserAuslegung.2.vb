@@ -70,7 +70,7 @@ Partial Public Class UserAuslegung
         Return True
     End Function
 
-    Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message
+    Public Overridable Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
         If checkItemsExist() Then
             Return Galnelio.Controls.StatusMonitor.Message.DESCAUSLEGUNG
         Else

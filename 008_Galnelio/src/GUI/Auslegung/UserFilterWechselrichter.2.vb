@@ -29,7 +29,7 @@ Partial Public Class UserFilterWechselrichter
 
 #Region "SaveMe()"
 
-    Public Sub SaveMe() Implements Navigation.IControlUserMainFrame.SaveMe
+    Public Sub SaveMe() Implements Controls.IReloadable.SaveMe
 
         ' Nothing is written here; saving is left to the handlers of eventWerteSpeichern, and
         ' without a handler the call has no effect. The handlers receive m_GespeicherteFilter as

@@ -20,5 +20,10 @@ Namespace GUI.Auslegung
             init()
         End Sub
 
+        ''' <summary>Der Filter gilt für das ganze Projekt, nicht je Dach.</summary>
+        Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
+            Return False
+        End Function
+
     End Class
 End Namespace
