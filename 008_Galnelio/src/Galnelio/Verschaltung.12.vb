@@ -121,7 +121,7 @@ Namespace Galnelio
                                 If klemme Is Nothing Then
                                     Continue For
                                 End If
-                                anzahl += klemme.Anzahl_Module
+                                anzahl += klemme.getAnzahlModule()
                             Next
 
                             Return anzahl

@@ -154,7 +154,7 @@ Partial Public Class Verschaltung
 
                     ' Example: 5 strings against a value of 3 gives Ceiling(2.5) = 3, which still
                     ' fits. The first tracker that does not fit ends the whole method.
-                    If Math.Ceiling(CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(intMPPCount).Strangzahl / 2) > intMaxModulZahlProString(intMPPCount) Then
+                    If Math.Ceiling(CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(intMPPCount).AnzahlStrings / 2) > intMaxModulZahlProString(intMPPCount) Then
                         boolVerschaltungMoeglich = False
                         Exit Sub
                     End If
@@ -187,7 +187,7 @@ Partial Public Class Verschaltung
                             End If
                         End If
 
-                        intStrangzahl = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).Strangzahl
+                        intStrangzahl = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).AnzahlStrings
 
                         ' Strings go one per input only if they fit and EinzelanschlussMoeglich is
                         ' set. Otherwise this tracker is paired even when pairing is not needed,
