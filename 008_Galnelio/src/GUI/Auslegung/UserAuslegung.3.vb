@@ -58,7 +58,7 @@ Partial Public Class UserAuslegung
                         ' The entries here line up with getVerschaltungen(False) by index. An
                         ' entry of zero draws no item, and zaehler counts only the items drawn, so
                         ' their numbers stay consecutive.
-                        For ianz = 0 To kmb.m_listVerschaltungenWieOft.Length - 1
+                        For ianz = 0 To kmb.m_listVerschaltungenWieOft.Count - 1
                             If kmb.m_listVerschaltungenWieOft(ianz) Then
                                 Dim le_Auslegung As New GUI.Auslegung.UserAuslegungItem()
                                 ' The item stays hidden until it has been added to the panel, so

@@ -109,7 +109,7 @@ Namespace GUI.Auslegung
         End Sub
 
         Protected Sub openVerschaltung_click(sender As Object, e As EventArgs)
-            oeffneVerschaltung()
+            oeffneVerschaltung_Sub()
         End Sub
     End Class
 

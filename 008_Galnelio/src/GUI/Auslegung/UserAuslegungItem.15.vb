@@ -241,7 +241,7 @@ Partial Public Class UserAuslegungItem
             zeichneStufe1(m_Stufe1Komponente, m_ColorHighlighting)
             CreateBorderFromControl(lblBezeichnungDC.Parent)
             RemoveToolTip(m_tt1)
-            setToolTip(m_tt1, lblBezeichnungDC, getDCFToolTippText(CType(m_Verschaltung.Freischalter.Element, Freischalter)))
+            setToolTip(m_tt1, lblBezeichnungDC, getDCFToolTippText(CType(m_Verschaltung.Freischalter.Artikel, Freischalter)))
         Else
             Try
                 zeichneStufe1(m_Stufe1Komponente, m_ColorHighlighting)

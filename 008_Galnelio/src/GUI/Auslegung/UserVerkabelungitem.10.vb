@@ -38,7 +38,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild4(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt4)
-                m_tt4.SetToolTip(Bild4, tooltipInhalt)
+                m_tt4.SetToolTip(picStufe4, tooltipInhalt)
 
                 setzeFarbeLinie45(False, m_ColorHighlighting)
                 RemoveToolTip(m_tt45)
@@ -111,7 +111,7 @@ Namespace GUI.Auslegung
 
                 setzeFarbeBild1(m_ColorHighlighting)
                 RemoveToolTip(m_tt1)
-                m_tt1.SetToolTip(Bild1, tooltipInhalt)
+                m_tt1.SetToolTip(picStufe1, tooltipInhalt)
 
                 setzeFarbeLinie12(m_ColorHighlighting)
                 RemoveToolTip(m_tt12)
