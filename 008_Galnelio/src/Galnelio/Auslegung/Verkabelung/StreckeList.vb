@@ -21,6 +21,27 @@ Namespace Galnelio.Auslegung.Verkabelung
         Public Sub addStrecke(ByVal p_Strecke As IStrecke)
             Strecken.Add(p_Strecke)
         End Sub
+
+        ' Die Strecken unter den Namen, unter denen die Verkabelungsmaske (FrmVerkabelung) sie liest.
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Strecken.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal p_Index As Integer) As IStrecke
+            Get
+                Return Strecken(p_Index)
+            End Get
+        End Property
+
+        Public Function ToArray() As IStrecke()
+            Return Strecken.ToArray()
+        End Function
+
+        Public Function getKabelstrecke(ByVal p_Index As Integer) As IStrecke
+            Return Strecken(p_Index)
+        End Function
     End Class
 
 End Namespace
