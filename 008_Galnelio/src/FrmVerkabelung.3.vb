@@ -41,7 +41,7 @@ Partial Public Class FrmVerkabelung
         For intI = 0 To p_arrKabelStreckenliste.Count - 1
             If p_arrKabelStreckenliste.ToArray()(intI).Streckentyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                 filllv(intI, p_arrKabelStreckenliste(intI))
-            ElseIf p_arrKabelStreckenliste.ToArray()(intI).Steckertyp = Galnelio.Typ.Stecker.STECKER Then
+            ElseIf p_arrKabelStreckenliste.ToArray()(intI).Stecker = Galnelio.Typ.Stecker.STECKER Then
                 filllv(intLvzIndex, p_arrKabelStreckenliste(intI))
                 intLvzIndex += 1
             End If
@@ -62,7 +62,7 @@ Partial Public Class FrmVerkabelung
     Private Function getListeKabelLaengen_m() As List(Of Decimal)
         Dim erstereslaufen As Boolean = True
         Dim retList As New List(Of Decimal)
-        For Each Kabelstrecke As Verkabelung.Strecke In m_arrKabelstrecken
+        For Each Kabelstrecke As Galnelio.Auslegung.Verkabelung.Strecke In m_arrKabelstrecken
             If erstereslaufen Then
                 retList.Add(CDec(Kabelstrecke.EinfacheLaenge_m))
                 erstereslaufen = False
