@@ -29,7 +29,7 @@ Partial Class UserGestellsystemCalnovia
                     CalnoviaGestell = New PVscout.BaseGestellsystem.Calnovia(CType(Galnelio.Artikel.PVModul.StandardModul, Galnelio.Artikel.PVModul))
                 End If
 
-                CalnoviaGestell.SonnenEinfallswinkel = p_SonnenEinfallwinkelGrad
+                CalnoviaGestell.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
             End If
             Me.GestellsystemtypenLaden()
 
@@ -107,9 +107,9 @@ Partial Class UserGestellsystemCalnovia
             ' Single-layer is tested before two-layer, so a rack with both flags is shown as
             ' single-layer. The Plus constructions are kept out of the plain AluGrid branches, so
             ' a Plus construction is never shown as plain AluGrid or AluGrid 100.
-            If CBool(CalnoviaGestell.IsEinlagig) = True Then
+            If CBool(CalnoviaGestell.istEinlagig) = True Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
-            ElseIf CBool(CalnoviaGestell.IsCalnoviaZweilagig) = True Then
+            ElseIf CBool(CalnoviaGestell.istZweilagig) = True Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG
             ElseIf CalnoviaGestell.IGestellsystem IsNot Nothing AndAlso TypeOf (CalnoviaGestell.IGestellsystem) Is PVscout.Gestellsystem.Calnovia.SingleFix Then
                 Me.cBox_Gestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX
@@ -136,20 +136,20 @@ Partial Class UserGestellsystemCalnovia
             ' trapezoidal sheet, and the choice is hidden.
             If p_VorGewaehlteDacheineckung IsNot Nothing Then
 
-                CalnoviaGestell.DefaultBefestigungsmittel = Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH
+                CalnoviaGestell.CalnoviaDacheindeckung = Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH
                 Me.cBox_Befestigungsmittel.Visible = False
 
             Else
                 Me.cBox_Befestigungsmittel.Visible = True
             End If
 
-            If Not CalnoviaGestell.DefaultBefestigungsmittel Is Nothing Then
+            If Not CalnoviaGestell.CalnoviaDacheindeckung Is Nothing Then
                 If Me.cBox_Befestigungsmittel.Items.Count > 0 Then
                     Dim i As Integer = 0
 
                     ' Fasteners are matched by their Bezeichnung, not by object identity.
                     For Each Typ As Calnovia.Typ.Befestigungsmittel In Me.cBox_Befestigungsmittel.Items
-                        If Typ.Bezeichnung = CalnoviaGestell.DefaultBefestigungsmittel.Bezeichnung Then
+                        If Typ.Bezeichnung = CalnoviaGestell.CalnoviaDacheindeckung.Bezeichnung Then
                             Me.cBox_Befestigungsmittel.SelectedIndex = i
                             Exit For
                         End If
@@ -160,7 +160,7 @@ Partial Class UserGestellsystemCalnovia
             End If
 
             ' KlickTop takes priority over the rack's stored hook variant.
-            If CalnoviaGestell.IstKlickTop Then
+            If CalnoviaGestell.KlickTop Then
                 Me.cBox_Hakenvariante.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop
             Else
                 Me.cBox_Hakenvariante.SelectedItem = CalnoviaGestell.Hakenvariante
@@ -168,7 +168,7 @@ Partial Class UserGestellsystemCalnovia
 
             ' With no default hook, the first entry without an article number is chosen, but only
             ' when nothing is selected yet.
-            If CalnoviaGestell.DefaultDachbefestigung Is Nothing Then
+            If CalnoviaGestell.Dachhaken Is Nothing Then
                 If Me.cBox_GestellDachhaken.SelectedIndex = -1 AndAlso Me.cBox_GestellDachhaken.Items.Count > 0 Then
                     Dim i As Integer = 0
 
@@ -186,7 +186,7 @@ Partial Class UserGestellsystemCalnovia
                     Dim i As Integer = 0
                     While i <= Me.cBox_GestellDachhaken.Items.Count - 1
 
-                        If CalnoviaGestell.DefaultDachbefestigung.Equals(CType(Me.cBox_GestellDachhaken.Items(i), Galnelio.[Interface].Statik.IDachbefestigung)) = True Then
+                        If CalnoviaGestell.Dachhaken.Equals(CType(Me.cBox_GestellDachhaken.Items(i), Galnelio.[Interface].Statik.IDachbefestigung)) = True Then
 
                             Me.cBox_GestellDachhaken.SelectedIndex = i
                             Exit While
@@ -249,7 +249,7 @@ Partial Class UserGestellsystemCalnovia
 
             'Klemmen
             'Default dort wo was ist
-            If CalnoviaGestell.DefaultModulklemmen Is Nothing Then
+            If CalnoviaGestell.Klemmsystem Is Nothing Then
                 ' Clamps follow the same rule: the stored default if found, otherwise the first
                 ' entry.
                 If Me.cBox_Modulklemmen.SelectedIndex = -1 AndAlso Not Me.cBox_Modulklemmen.Items.Count = 0 Then
@@ -259,7 +259,7 @@ Partial Class UserGestellsystemCalnovia
                 If Me.cBox_Modulklemmen.Items.Count > 0 Then
                     Dim i As Integer = 0
                     While i <= Me.cBox_Modulklemmen.Items.Count - 1
-                        If CType(Me.cBox_Modulklemmen.Items(i), Calnovia.Typ.Klemmsystem).Equals(CalnoviaGestell.DefaultModulklemmen) Then
+                        If CType(Me.cBox_Modulklemmen.Items(i), Calnovia.Typ.Klemmsystem).Equals(CalnoviaGestell.Klemmsystem) Then
                             Me.cBox_Modulklemmen.SelectedIndex = i
                             Exit While
                         End If

@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystem
         ' angle, so the selections below fall back to their defaults.
         If gS Is Nothing Then
             gS = New PVscout.BaseGestellsystem.LANDANEX()
-            gS.AutoWinkel = p_SonnenEinfallwinkelGrad
+            gS.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         istFlachdach = False
@@ -54,20 +54,20 @@ Partial Public Class UserGestellsystem
 
         ' On a flat roof none of the first four branches can match, so only south or east-west
         ' mounting or the first type remains.
-        If gS.IstEinlagig AndAlso Not istFlachdach AndAlso Not gS.IstEinlegesystem Then
+        If gS.IstEinlagig AndAlso Not istFlachdach AndAlso Not gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso Not gS.IstEinlegesystem Then
+        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso Not gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG
             cbGrundtraegerKurzeSchiene.Visible = True
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstEinlagig AndAlso Not istFlachdach AndAlso gS.IstEinlegesystem Then
+        ElseIf gS.IstEinlagig AndAlso Not istFlachdach AndAlso gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_EINLAGIG
             cbKurzeSchienenVerwenden.Visible = True
 
-        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso gS.IstEinlegesystem Then
+        ElseIf gS.IstZweilagig AndAlso Not istFlachdach AndAlso gS.istEinlege Then
             cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG
             cbGrundtraegerKurzeSchiene.Visible = True
             cbKurzeSchienenVerwenden.Visible = True
@@ -91,9 +91,9 @@ Partial Public Class UserGestellsystem
         ' is chosen.
         HakenLaden(d.GetDacheindeckung(), CType(cmbGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
 
-        If gS.Haken IsNot Nothing AndAlso cmbHaken.Items.Count > 0 Then
+        If gS.Dachhaken IsNot Nothing AndAlso cmbHaken.Items.Count > 0 Then
             For y As Integer = 0 To cmbHaken.Items.Count - 1
-                If gS.Haken.Equals(DirectCast(cmbHaken.Items(y), LANDANEX.Artikel.Haken)) Then
+                If gS.Dachhaken.Equals(DirectCast(cmbHaken.Items(y), LANDANEX.Artikel.Haken)) Then
                     cmbHaken.SelectedIndex = y
                     Exit For
                 End If
@@ -142,18 +142,18 @@ Partial Public Class UserGestellsystem
 
         ' Only angles from 1 to 90 degrees are taken as they are. For example, 0 or 95 falls back
         ' to the current system's angle when that is above 1, otherwise to the standard angle.
-        If gS.AutoWinkel < 1 Or gS.AutoWinkel > 90 Then
+        If gS.SonnenEinfallwinkel_grad < 1 Or gS.SonnenEinfallwinkel_grad > 90 Then
             Try
-                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem IsNot Nothing AndAlso getAktuellesDach().AktuellesGestellsystem.AutoWinkel > 1 Then
-                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(getAktuellesDach().AktuellesGestellsystem.AutoWinkel)
+                If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().Gestellsystem IsNot Nothing AndAlso getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(getAktuellesDach().Gestellsystem.NeigungWinkel_Grad)
                 Else
-                    DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(PVscout.Gestellsystem.GestellsystemManager.StandardAufstellwinkel())
+                    DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch ex As Exception
-                DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = CDec("")
+                DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
             End Try
         Else
-            DirectCast(ParentForm, FrmGestellsystem).nmAufstellwinkel.Value = New Decimal(gS.AutoWinkel)
+            DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(gS.SonnenEinfallwinkel_grad)
         End If
 
         ' Runs last so that it overrides the visibility set by the type branches. Hooks are also

@@ -38,7 +38,7 @@ Partial Public Class UserGestellsystem
         ' The current drawing must be a DatenDachzeichnung, or this cast throws. Its height, roof
         ' type, pitch and the trapezoid material and overhang all come from it, and it is not
         ' checked for Nothing.
-        Dim altGestellsystem As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuelleDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim altGestellsystem As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim AufstaenderungHoehe As Integer = ModPVscout.getStandardAufstaenderungHoehe()
         Dim VerschatWinkel As Double = 10
         Dim EinlagigWindRichtung As Double = 2
@@ -71,7 +71,7 @@ Partial Public Class UserGestellsystem
             PVModul = Me.Parent.PVModul
         Else
             Projekt = ModPVscout.g_projekt
-            PVModul = TryCast(ModPVscout.getAktuelleDachzeichnung().PVModul, Galnelio.Artikel.PVModul)
+            PVModul = TryCast(ModPVscout.getAktuellesDach().PVModul, Galnelio.Artikel.PVModul)
         End If
 
         ' Item1 is the snow load and Item2 is the wind load. Swapping them would pass the loads
@@ -128,8 +128,8 @@ Partial Public Class UserGestellsystem
                     GelVerfeinerung = DirectCast(Me.ComboBoxGelaendekategorieVerfeinerung.SelectedItem, Galnelio.Standort.Typ.GelaendekategorieVerfeinerung)
                 End If
 
-                If Me.KlemmTypComboboxFlachdach.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.KlemmTypComboboxFlachdach.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
             End If
 
@@ -178,8 +178,8 @@ Partial Public Class UserGestellsystem
                     SchienenArtWo = DirectCast(Me.ComboBoxTraegerprofilGt.SelectedItem, Zenlalio.Typ.Schienentyp)
                 End If
 
-                If Me.KlemmTypCombobox.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.KlemmTypCombobox.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
 
                 If Me.ComboBoxStaenderabstand.SelectedIndex <> -1 Then

@@ -70,6 +70,13 @@ Namespace PVscout.Gestellsystem.SelraRio
         End Property
 
         ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
+        ''' <summary>
         ''' Der anzunehmende Druck durch Wind in kN pro m Quadrat.
         ''' </summary>
         Private m_Winddruck_kN_pro_m2 As Decimal
@@ -198,7 +205,7 @@ Namespace PVscout.Gestellsystem.SelraRio
                 If Not l_gewaehltesModul Is Nothing AndAlso _
                    (Not l_ModulDatenbank Is Nothing AndAlso l_ModulDatenbank.Count <> 0) Then
 
-                    If ModDatenbankSelraRio.bfb(l_gewaehltesModul) Is Nothing Then
+                    If ModDatenbankSelraRio.getStuetzeZuPvModul(l_gewaehltesModul) Is Nothing Then
                         If p_WarnungAusgeben = True Then
                             ModMsgBox.MsgBox(Sprache.getText("KeinSelraRioModulGewaehlt"), MsgBoxStyle.Information, "", 0UI, 0US, 0)
                         End If
@@ -349,6 +356,25 @@ Namespace PVscout.Gestellsystem.SelraRio
         Public Overridable ReadOnly Property Aufstaenderungswinkel_Grad() As System.Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Aufstaenderungswinkel_Grad
             Get
                 Return 0D
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
             End Get
         End Property
 
