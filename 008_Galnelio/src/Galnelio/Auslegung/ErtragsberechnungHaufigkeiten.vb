@@ -249,7 +249,7 @@ Module ErtragsberechnungHaufigkeiten
 			Dim strWRKennlinie As String = String.Empty
 			Dim mitProFeld As Boolean = False
 
-			rueckTrue = Berechnung.Elektrik.Ertrag.getErtrag_SiebzigProzentRegel(einstrahlungsHäufigkeiten, temperaturen, generatorenIstallationen_keep_empty_list, lstCorrectedPVModuleCountWithPVModuleID, CType(p_Verschaltung.Wechselrichter.PdcNenn_W, Double), CType(p_Verschaltung.Wechselrichter.getPdcMax_W(), Double), CType(p_Verschaltung.Wechselrichter.PacNenn_VA, Double),
+			rueckTrue = Berechnung.Elektrik.Ertrag.getErtrag_SiebzigProzentRegel(einstrahlungsHäufigkeiten, temperaturen, generatorenIstallationen_keep_empty_list, lstCorrectedPVModuleCountWithPVModuleID, CType(p_Verschaltung.Wechselrichter.PdcNenn_W, Double), CType(p_Verschaltung.Wechselrichter.getPdcMax_W(1D), Double), CType(p_Verschaltung.Wechselrichter.PacNenn_VA, Double),
 																						strWRKennlinien,
 																						CType(p_Verschaltung.Wechselrichter.EtaMax_Absolute * 100, Double), CType(p_Verschaltung.Wechselrichter.EtaEuro_Absolute * 100, Double),
 																						CType(p_Verschaltung.Wechselrichter.UmppMin_V, Double), CType(p_Verschaltung.Wechselrichter.UmppMax_V, Double),
@@ -292,7 +292,7 @@ Module ErtragsberechnungHaufigkeiten
 			total += list.Item(j) * p_Verschaltung.getAnzahlModuleAnMPPT(j)
 		Next
 
-		total = total / p_Verschaltung.ArrAnschlussklemmen.getAnzahlModule(False)
+		total = total / p_Verschaltung.ArrAnschlussklemmen.getAnzahlModule()
 		' Writes into the same slot the cache check above reads, so later calls with the same
 		' damping side return without recalculating.
 		If p_mitDaempfung_Faktor < 1 Then
@@ -328,11 +328,11 @@ Module ErtragsberechnungHaufigkeiten
 			' not needed.
 			getErtrag_Verschaltung_kWh(p_Kombination.getVerschaltungen(False)(i), p_einstrahlungsHäufigkeiten, p_Temperaturen, p_mitDaempfung_Faktor)
 			' Wirings without modules add nothing to the weighted sum.
-			If p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule(False) <> 0 Then
+			If p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule() <> 0 Then
 				If p_mitDaempfung_Faktor < 1 Then
-					dblRueck += p_Kombination.getVerschaltungen(False)(i).PerformanceRatio_Gedaempft_prozent * (p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule(False))
+					dblRueck += p_Kombination.getVerschaltungen(False)(i).PerformanceRatio_Gedaempft_prozent * (p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule())
 				Else
-					dblRueck += p_Kombination.getVerschaltungen(False)(i).PerformanceRatio_prozent * (p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule(False))
+					dblRueck += p_Kombination.getVerschaltungen(False)(i).PerformanceRatio_prozent * (p_Kombination.getVerschaltungen(False)(i).ArrAnschlussklemmen.getAnzahlModule())
 				End If
 			End If
 		Next

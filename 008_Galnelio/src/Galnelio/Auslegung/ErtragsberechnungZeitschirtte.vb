@@ -71,13 +71,13 @@ Module ErtragsberechnungZeitschirtte
                                                                , p_Zeitschritteinheit_Minuten As Double) As Double
 
         Dim jahresErtrag_Kombination_kWh As Decimal = Nothing
-        For v = 0 To p_Kombination.getVerschaltungen.Count - 1
+        For v = 0 To p_Kombination.getVerschaltungen(False).Count - 1
             ' Each call also writes the yield and ratio fields of that setup as a side effect.
-            jahresErtrag_Kombination_kWh += getErtrag_Verschaltung_kWh(p_Kombination.getVerschaltungen(v), p_einstrahlungsZeitschritte, p_Temperaturen, p_mitDaempfung_SiebzigProzent, p_Zeitschritteinheit_Minuten)
+            jahresErtrag_Kombination_kWh += getErtrag_Verschaltung_kWh(p_Kombination.getVerschaltungen(False)(v), p_einstrahlungsZeitschritte, p_Temperaturen, p_mitDaempfung_SiebzigProzent, p_Zeitschritteinheit_Minuten)
 
         Next
 
-        Return jahresErtrag_Kombination_kWh / (p_Kombination.getGesamtPVLeistung_W / 1000)
+        Return jahresErtrag_Kombination_kWh / (p_Kombination.getGesamtPVLeistung_W(False) / 1000)
 
     End Function
 
@@ -194,22 +194,22 @@ Module ErtragsberechnungZeitschirtte
 
 
         Dim sum As Decimal = Nothing
-        For v = 0 To p_Kombination.getVerschaltungen.Count - 1
+        For v = 0 To p_Kombination.getVerschaltungen(False).Count - 1
 
-            getErtrag_Verschaltung_kWh(p_Kombination.getVerschaltungen(v), p_einstrahlungsZeitschritte, p_Temperaturen, p_mitDaempfung_SiebzigProzent, p_Zeitschritteinheit_Minuten)
+            getErtrag_Verschaltung_kWh(p_Kombination.getVerschaltungen(False)(v), p_einstrahlungsZeitschritte, p_Temperaturen, p_mitDaempfung_SiebzigProzent, p_Zeitschritteinheit_Minuten)
             ' Reads the field that matches the flag, because getErtrag_Verschaltung_kWh fills only
             ' that set.
             If p_mitDaempfung_SiebzigProzent = False Then
-                sum += p_Kombination.getVerschaltungen(v).PerformanceRatio_prozent * p_Kombination.getVerschaltungen(v).ArrAnschlussklemmen.getAnzahlModule
+                sum += p_Kombination.getVerschaltungen(False)(v).PerformanceRatio_prozent * p_Kombination.getVerschaltungen(False)(v).ArrAnschlussklemmen.getAnzahlModule
             Else
 
-                sum += p_Kombination.getVerschaltungen(v).PerformanceRatio_Gedaempft_prozent * p_Kombination.getVerschaltungen(v).ArrAnschlussklemmen.getAnzahlModule
+                sum += p_Kombination.getVerschaltungen(False)(v).PerformanceRatio_Gedaempft_prozent * p_Kombination.getVerschaltungen(False)(v).ArrAnschlussklemmen.getAnzahlModule
             End If
 
         Next
 
 
-        Return sum / p_Kombination.getAnzahlPVModule
+        Return sum / p_Kombination.getAnzahlPVModule(False)
 
     End Function
 
@@ -245,9 +245,9 @@ Module ErtragsberechnungZeitschirtte
 
 
         Dim ergebnis As Ertragsberechnung.Zeitschritte.Rueckgabe = Nothing
-        For v = 0 To p_Kombination.getVerschaltungen.Count - 1
+        For v = 0 To p_Kombination.getVerschaltungen(False).Count - 1
             Dim rueckgabe_ertrag_Verschaltung As New Ertragsberechnung.Zeitschritte.Rueckgabe()
-            rueckgabe_ertrag_Verschaltung = getErtrag_Verschltung_Zeitschritte(p_Kombination.getVerschaltungen(v) _
+            rueckgabe_ertrag_Verschaltung = getErtrag_Verschltung_Zeitschritte(p_Kombination.getVerschaltungen(False)(v) _
                                                                         , p_einstrahlungsZeitschritte _
                                                                         , p_Temperaturen _
                                                                         , p_mitDaempfung_SiebzigProzent _
@@ -367,7 +367,7 @@ Module ErtragsberechnungZeitschirtte
                                                      , inversterTyp _
                                                      , Wechselrichter_StringIDcMaXList _
                                                      , p_Verschaltung.Wechselrichter.PdcNenn_W _
-                                                     , p_Verschaltung.Wechselrichter.getPdcMax_W _
+                                                     , p_Verschaltung.Wechselrichter.getPdcMax_W(1D) _
                                                      , p_Verschaltung.Wechselrichter.PacNenn_VA _
                                                      , Wechselrichter_WirkungsgradKurven_wri _
                                                      , p_Verschaltung.Wechselrichter.EtaMax_Absolute * 100 _
