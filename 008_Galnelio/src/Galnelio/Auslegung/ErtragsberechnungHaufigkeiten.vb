@@ -32,9 +32,9 @@ Module ErtragsberechnungHaufigkeiten
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Monocrystalline
 		End If
 
-		If (CType(p_pvm, Galnelio.Artikel.PVModul)).Zelltechnologie = Typ.Zellen.MONOKRISTALLIEN Then
+		If (CType(p_pvm, Galnelio.Artikel.PVModul)).Technologie = Typ.Zellen.MONOKRISTALLIEN Then
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Monocrystalline
-		ElseIf (CType(p_pvm, Galnelio.Artikel.PVModul)).Zelltechnologie = Typ.Zellen.POLYKRISTALLIEN Then
+		ElseIf (CType(p_pvm, Galnelio.Artikel.PVModul)).Technologie = Typ.Zellen.POLYKRISTALLIEN Then
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Polycrystalline
 		Else
 			Return Berechnung.Elektrik.Simulation.Celltechnology.Unknown

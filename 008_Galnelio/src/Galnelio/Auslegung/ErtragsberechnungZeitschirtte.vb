@@ -50,10 +50,10 @@ Module ErtragsberechnungZeitschirtte
         If p_pvm Is Nothing Then
             Return Celltechnology.c_Si
         End If
-        If DirectCast(p_pvm, PVModul).Zelltechnologie = Typ.Zellen.MONOKRISTALLIEN Then
+        If DirectCast(p_pvm, PVModul).Technologie = Typ.Zellen.MONOKRISTALLIEN Then
             Return Celltechnology.c_Si
         End If
-        If DirectCast(p_pvm, PVModul).Zelltechnologie = Typ.Zellen.POLYKRISTALLIEN Then
+        If DirectCast(p_pvm, PVModul).Technologie = Typ.Zellen.POLYKRISTALLIEN Then
             Return Celltechnology.mc_Si
         End If
         Return Celltechnology.CZTS_CZT
