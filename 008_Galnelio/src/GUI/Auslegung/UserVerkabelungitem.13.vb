@@ -127,14 +127,14 @@ Partial Public Class UserVerkabelungitem
         Dim strecken As Galnelio.[Interface].Elektrik.IStrecke()
 
         If Me.m_Verschaltung IsNot Nothing Then
-            ' The routes are looked up by the enum name of the start point. A missing route gives
+            ' The routes are looked up by their start point. A missing route gives
             ' the fallback text, and a missing m_Verschaltung gives an empty string.
             If Me.m_Verschaltung.Verkabelung IsNot Nothing AndAlso
-               Me.m_Verschaltung.Verkabelung.Leitungswege IsNot Nothing AndAlso
-               Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString) IsNot Nothing AndAlso
-               Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Strecken IsNot Nothing Then
+               Me.m_Verschaltung.Verkabelung.Kabelstrecken IsNot Nothing AndAlso
+               Me.m_Verschaltung.Verkabelung.Kabelstrecken(p_StartId) IsNot Nothing AndAlso
+               Me.m_Verschaltung.Verkabelung.Kabelstrecken(p_StartId).Strecken IsNot Nothing Then
 
-                strecken = Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Strecken
+                strecken = Me.m_Verschaltung.Verkabelung.Kabelstrecken(p_StartId).ToArray()
                 ' Each element is cast to Strecke, so any other IStrecke implementation throws
                 ' here.
                 For Each strecke As Galnelio.Auslegung.Verkabelung.Strecke In strecken
@@ -152,7 +152,7 @@ Partial Public Class UserVerkabelungitem
                                 spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
                                 ' i counts listed entries only. With Count = 3, entries 0 and 1
                                 ' get the separator and the third does not.
-                                If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
+                                If i < Me.m_Verschaltung.Verkabelung.Kabelstrecken(p_StartId).Count - 1 Then
                                     spannungsabfallText = spannungsabfallText & ""
                                 End If
                                 i += 1
@@ -166,7 +166,7 @@ Partial Public Class UserVerkabelungitem
                             End If
                         Else
                             spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
-                            If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
+                            If i < Me.m_Verschaltung.Verkabelung.Kabelstrecken(p_StartId).Count - 1 Then
                                 spannungsabfallText = spannungsabfallText & ""
                             End If
                             i += 1

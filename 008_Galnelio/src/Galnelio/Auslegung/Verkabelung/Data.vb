@@ -6,6 +6,25 @@ Namespace Galnelio.Auslegung.Verkabelung
     Public Class Data
         Public Property KabelStreckeListeArr As StreckeListeArray
         Public Property SteckerBuchseListe As Galnelio.Artikel.SteckerBuchseListe
+
+        ''' <summary>
+        ''' Die Streckenlisten nach ihrem Startpunkt (PerepherieIndex, wie StreckeList.StartIndex =
+        ''' PerepherieIndex.getWert); ein Startpunkt ohne Liste gibt Nothing.
+        ''' </summary>
+        Public ReadOnly Property Kabelstrecken As Hashtable
+            Get
+                Dim tabelle As New Hashtable
+                If KabelStreckeListeArr Is Nothing Then Return tabelle
+                Dim punkte As Galnelio.Typ.PerepherieIndex() = {Galnelio.Typ.PerepherieIndex.PV, Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.YST, Galnelio.Typ.PerepherieIndex.MV2, Galnelio.Typ.PerepherieIndex.DCF, Galnelio.Typ.PerepherieIndex.WR}
+                For Each liste As StreckeList In KabelStreckeListeArr.StreckeListen
+                    If liste Is Nothing Then Continue For
+                    For Each punkt As Galnelio.Typ.PerepherieIndex In punkte
+                        If punkt.getWert() = liste.StartIndex AndAlso Not tabelle.ContainsKey(punkt) Then tabelle.Add(punkt, liste)
+                    Next
+                Next
+                Return tabelle
+            End Get
+        End Property
     End Class
 
 End Namespace
