@@ -6,7 +6,7 @@ Imports Galnelio.Helper
 
 
 Partial Public Class FrmVerkabelung
-    Inherits Galnelio.Forms.FrmBase
+    Inherits FrmBase
 
 #Region " Membervariablen "
 
@@ -41,9 +41,9 @@ Partial Public Class FrmVerkabelung
 
                     ' Cross-sections are refilled for the new length first, so the types that
                     ' follow are filtered by a current cross-section before one is re-selected.
-                    Me.fillComboKabelquerschnittByKabellaenge(emKabelquerschnitt.Control, kabelstrecke.Kabelquerschnitt, CDec(CType(sender, Galnelio.Controls.ComboBox).SelectedItem))
+                    Me.fillComboKabelquerschnittByKabellaenge(emKabelquerschnitt.Control, kabelstrecke.Nennquerschnitt_mm2, CDec(CType(sender, Galnelio.Controls.ComboBox).SelectedItem))
 
-                    Me.fillComboKabeltypenByKabelquerschnitt(emKabeltyp.Control, kabelstrecke.Kabelquerschnitt, kabelstrecke.Kabellaenge)
+                    Me.fillComboKabeltypenByKabelquerschnitt(emKabeltyp.Control, kabelstrecke.Nennquerschnitt_mm2, CDec(kabelstrecke.EinfacheLaenge_m))
 
                     Me.selectKabeltyp(CType(emKabeltyp.Control, Galnelio.Controls.ComboBox))
 

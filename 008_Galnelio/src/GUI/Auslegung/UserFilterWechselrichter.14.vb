@@ -24,8 +24,8 @@ Partial Public Class UserFilterWechselrichter
     ''' Every value is ByRef so the handler fills them in for the caller to read after raising the
     ''' event.
     ''' </summary>
-    Public Delegate Sub eventWerteLadenEventHandler(ByVal p_sender As Object, ByRef r_lstFiler As PVGenerator.FilterWechselrichterListe, ByRef r_filter As Galnelio.PVGenerator.FilterWechselrichter, ByRef r_lstArtikelnummern As List(Of String), ByRef r_minValueACNennleistung As Decimal, ByRef r_maxValueACNennleistung As Decimal, ByRef r_minValueDCNennleistung As Decimal, ByRef r_maxValueDCNennleistung As Decimal, ByRef r_minValueACNennleistung_Total As Decimal, ByRef r_maxValueACNennleistung_Total As Decimal)
-    Public Delegate Sub eventWerteSpeichernEventHandler(ByVal p_sender As Object, ByVal p_lstFiler As PVGenerator.FilterWechselrichterListe, ByVal p_filter As Galnelio.PVGenerator.FilterWechselrichter, ByVal p_lstArtikelnummern As List(Of String), ByVal p_WRSicherungZeichnen As Boolean)
+    Public Delegate Sub eventWerteLadenEventHandler(ByVal p_sender As Object, ByRef r_lstFiler As Galnelio.PVGenerator.FilterWechselrichterListe, ByRef r_filter As Galnelio.PVGenerator.FilterWechselrichter, ByRef r_lstArtikelnummern As List(Of String), ByRef r_minValueACNennleistung As Decimal, ByRef r_maxValueACNennleistung As Decimal, ByRef r_minValueDCNennleistung As Decimal, ByRef r_maxValueDCNennleistung As Decimal, ByRef r_minValueACNennleistung_Total As Decimal, ByRef r_maxValueACNennleistung_Total As Decimal)
+    Public Delegate Sub eventWerteSpeichernEventHandler(ByVal p_sender As Object, ByVal p_lstFiler As Galnelio.PVGenerator.FilterWechselrichterListe, ByVal p_filter As Galnelio.PVGenerator.FilterWechselrichter, ByVal p_lstArtikelnummern As List(Of String), ByVal p_WRSicherungZeichnen As Boolean)
 
 
 #End Region
