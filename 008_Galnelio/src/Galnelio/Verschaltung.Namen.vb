@@ -52,6 +52,18 @@ Partial Public Class Verschaltung
         End Set
     End Property
 
+    ''' <summary>
+    ''' Hängt eine Modulverteiler-Stufe an: die erste füllt Stufe 1, die nächste Stufe 2 (die
+    ''' Verteiler der zweiten Ebene hinter denen der ersten).
+    ''' </summary>
+    Public Sub AddeModulverteiler(ByVal p_Stufe As Galnelio.Stufe.Modulverteiler)
+        If m_ModulverteilerStufe1 Is Nothing Then
+            m_ModulverteilerStufe1 = p_Stufe
+        Else
+            m_ModulverteilerStufe2 = p_Stufe
+        End If
+    End Sub
+
 End Class
 
 
