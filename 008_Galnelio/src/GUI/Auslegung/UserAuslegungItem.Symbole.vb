@@ -9,6 +9,10 @@ Partial Public Class UserAuslegungItem
 
     Friend WithEvents tmrReset As New Timer
 
+    ' Hintergrund einer Zeile ohne Hervorhebung: Color.Empty setzt BackColor zurück, die Zeile
+    ' zeigt wieder den Hintergrund ihres Containers.
+    Protected Shared ReadOnly Highlighting_Default_Color As Color = Color.Empty
+
     ' Beschriftungen der Stufen; der Designer legt sie nicht an.
     Friend WithEvents lblInfo0 As New Galnelio.Controls.Label
     Friend WithEvents lblInfo1 As New Galnelio.Controls.Label
