@@ -63,7 +63,7 @@ Namespace GUI.Auslegung
                 Catch ex As Exception
                     ' If the failure comes before the last step, no restore callback is registered
                     ' for this sender.
-                    ErrorMessage("modul.openVerkabelungDCTrennschalterbisPV_MouseEnter" & ex.Message & vbNewLine & ex.StackTrace)
+                    Log("modul.openVerkabelungDCTrennschalterbisPV_MouseEnter" & ex.Message & vbNewLine & ex.StackTrace)
                     Exit Sub
                 End Try
             End If
@@ -89,7 +89,7 @@ Namespace GUI.Auslegung
                 ' Only left clicks on a picture box request cables and set the wait cursor. Other
                 ' senders raise the request directly, with no button check and no wait cursor.
                 If TryCast(e, System.Windows.Forms.MouseEventArgs).Button = System.Windows.Forms.MouseButtons.Left Then
-                    Meta_Cursor = Cursors.WaitCursor
+                    Me.Cursor = Cursors.WaitCursor
                     ' The request carries the circuit index and the section's end points, WR to
                     ' YST. setzeGueltigeKabel is passed as the callback for the result.
                     RaiseEvent holeGueltigeKabelAusDatenbank(Me, AddressOf setzeGueltigeKabel, Me.m_VerschaltungsIndex, PerepherieIndex.WR, PerepherieIndex.YST)
@@ -152,7 +152,7 @@ Namespace GUI.Auslegung
                     ' section's leave handler is handed over as the restore callback.
                     m_reset = New resetRegion(sender, e, AddressOf openVerkabelungWRbisYStecker_MouseLeave)
                 Catch ex As Exception
-                    ErrorMessage("modul.openVerkabelungWRbisYStecker_MouseEnter" & ex.Message & vbNewLine & ex.StackTrace)
+                    Log("modul.openVerkabelungWRbisYStecker_MouseEnter" & ex.Message & vbNewLine & ex.StackTrace)
                     Exit Sub
                 End Try
             End If
@@ -176,7 +176,7 @@ Namespace GUI.Auslegung
         Private Sub openVerkabelungYSteckerbisPV_click(sender As Object, e As System.EventArgs)
             If TypeOf (sender) Is Galnelio.Controls.PictureBox Then
                 If TryCast(e, System.Windows.Forms.MouseEventArgs).Button = System.Windows.Forms.MouseButtons.Left Then
-                    Meta_Cursor = Cursors.WaitCursor
+                    Me.Cursor = Cursors.WaitCursor
                     ' The same request for the section from YST to PV.
                     RaiseEvent holeGueltigeKabelAusDatenbank(Me, AddressOf setzeGueltigeKabel, Me.m_VerschaltungsIndex, PerepherieIndex.YST, PerepherieIndex.PV)
                 End If
