@@ -163,6 +163,32 @@ Partial Public Class UserAuslegungItem
         End Get
     End Property
 
+    ' Die Farbe einer ganzen Leitung der Verkabelungszeile: jede Teilstrecke der Leitung wird in
+    ' dieser Farbe gezeichnet (wie beim Verlassen der hervorgehobenen Leitung).
+    Protected WriteOnly Property FarbeWRbisPV As Color
+        Set(value As Color)
+            faerbeVerkabelungWRbisDCTrennschalter(value)
+            faerbeVerkabelungDCTrennschalterbisMV1(value)
+            faerbeVerkabelungMV1bisMV2(value)
+            faerbeVerkabelungMV2bisPV(value)
+        End Set
+    End Property
+
+    Protected WriteOnly Property FarbeWRbisYStecker As Color
+        Set(value As Color)
+            faerbeVerkabelungWRbisDCTrennschalter(value)
+            faerbeVerkabelungDCTrennschalterbisMV1(value)
+            faerbeVerkabelungMV1bisMV2(value)
+            faerbeVerkabelungMV2bisYStecker(value)
+        End Set
+    End Property
+
+    Protected WriteOnly Property FarbeYSteckerbisPV As Color
+        Set(value As Color)
+            faerbeVerkabelungYSteckerbisPV(True, value)
+        End Set
+    End Property
+
 #Region "Bausteine"
 
     Protected Sub zeichneHintergrund(ByVal p_color As Color)
