@@ -24,7 +24,7 @@ Partial Public Class UserAuslegungAlternative
 
         ' The list and both buttons share one rule: they are enabled only while hatKombinationen
         ' returns True.
-        ListAusBerechnung.setEnabled(ucWechselrichterkonfig.hatKombinationen(), True)
+        lvListe.setEnabled(ucWechselrichterkonfig.hatKombinationen(), True)
         butUebersichtAnzeigen.setEnabled(ucWechselrichterkonfig.hatKombinationen(), True)
         butDetailsAnzeigen.setEnabled(ucWechselrichterkonfig.hatKombinationen(), True)
         ' Enabled here and disabled right after when hasSpeicher is False, so the display choice
@@ -91,7 +91,7 @@ Partial Public Class UserAuslegungAlternative
         ' and the Bezeichnung column 160.
         Dim width As Integer = CInt(MoPvCoutControl.glob.MPII.TiM.Width / 32)
 
-        listView = Me.ListAusBerechnung
+        listView = Me.lvListe
 
 
         listView.Columns.Add(New Galnelio.Controls.ColumnHeader(MPII.M.Einheit, 1 * width, HorizontalAlignment.Right))
