@@ -160,10 +160,10 @@ p_kombination, -1)
 
                 frm.SetPicSize(400)
 
-                frm.PictureBox1.BackgroundImageLayout = ImageLayout.Center
+                frm.pbDiagram.BackgroundImageLayout = ImageLayout.Center
                 ' The pie is drawn 20 pixels narrower than the box and centered; a 400-pixel-wide
                 ' box gives a 380-pixel image with 10 pixels free on each side.
-                frm.PictureBox1.BackgroundImage = ModPVscout.GetDiagrammPiechart(frm.PictureBox1.Width - 20, frm.PictureBox1.Height, m_KombinationsList(m_index), False)
+                frm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammPiechart(frm.pbDiagram.Width - 20, frm.pbDiagram.Height, m_KombinationsList(m_index), False)
 
                 frm.Show()
             End If
