@@ -91,4 +91,25 @@ Public Class KombinationDataTest
         Assert.False(kombi.Equals(andere))
     End Sub
 
+    ''' <summary>
+    ''' Die Performance Ratio der Kombination ist die ihrer Verschaltungen, gewichtet mit deren
+    ''' PV-Leistung: A 2 * 10 * 400 W = 8000 W mit 80 %, B 1 * 8 * 400 W = 3200 W mit 90 %;
+    ''' (8000 * 80 + 3200 * 90) / 11200 = 928000 / 11200 = 82,857 %. Die AC-Nennleistung ist die
+    ''' Summe der Wechselrichter: 5000 + 3000 = 8000 VA.
+    ''' </summary>
+    <Fact>
+    Public Sub PerformanceRatioGewichtetMitDerPVLeistung()
+        Dim kombi As New Kombination.Data()
+        Dim a As Verschaltung = verschaltung(wr("WR-A", 5000D, 3), 2, 10)
+        a.PerformanceRatio_prozent = 80
+        Dim b As Verschaltung = verschaltung(wr("WR-B", 3000D, 1), 1, 8)
+        b.PerformanceRatio_prozent = 90
+        kombi.addVerschaltung(a, 1)
+        kombi.addVerschaltung(b, 1)
+
+        Assert.Equal(928000.0 / 11200.0, kombi.getPerformanceRatio_Prozent(), 6)
+        Assert.Equal(8000.0, kombi.getGesamtACNennLeistung_W(False))
+        Assert.Equal(0.0, New Kombination.Data().getPerformanceRatio_Prozent())
+    End Sub
+
 End Class

@@ -43,7 +43,7 @@ Namespace Galnelio.Auslegung.Kombination
             Dim summeGewichtet As Double = 0
             For i As Integer = 0 To m_listVerschaltungen.Count - 1
                 If m_listVerschaltungen(i) Is Nothing Then Continue For
-                Dim leistung As Double = getGewicht(i, p_gruppiert) * CDbl(m_listVerschaltungen(i).getGesamtPVLeistung_W())
+                Dim leistung As Double = getGewicht(i, p_gruppiert) * getPVLeistung_W(m_listVerschaltungen(i))
                 summeLeistung += leistung
                 summeGewichtet += leistung * m_listVerschaltungen(i).PerformanceRatio_prozent
             Next
