@@ -156,6 +156,11 @@ Namespace Galnelio.Auslegung
             Return DCOptimierer
         End Function
 
+        ''' <summary>Das Modul der Verschaltung (wie setWechselrichter den Wechselrichter).</summary>
+        Public Sub setModul(ByVal p_Modul As Galnelio.Artikel.PVModul)
+            PVModul = p_Modul
+        End Sub
+
     End Class
 
 End Namespace
