@@ -8,7 +8,7 @@ Partial Public Class UserAuslegungItem
     Inherits System.Windows.Forms.UserControl
 
 
-    Public Overridable Sub setVerschaltung(ByRef p_Verschaltung As Verschaltung, p_Speicher As PvSpeicher, p_KombinationMitWrUndIntegriertenSpeicher As Boolean)
+    Public Overridable Sub setVerschaltung(ByRef p_Verschaltung As Verschaltung, p_Speicher As Galnelio.Artikel.PvSpeicher, p_KombinationMitWrUndIntegriertenSpeicher As Boolean)
 
         Me.m_Verschaltung = Nothing
         Me.m_Verschaltung = p_Verschaltung
