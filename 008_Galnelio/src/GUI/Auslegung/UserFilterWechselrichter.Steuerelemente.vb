@@ -61,7 +61,7 @@ Partial Public Class UserFilterWechselrichter
 
     ' Weitere Namen der Teile für dieselben Steuerelemente: Wechselrichter- und Herstellerliste,
     ' Auswahl der gespeicherten Filter (ihr Handler heißt comboFilterWaehlen_SelectedIndexChanged),
-    ' Technologie, Datenbankstand, Montageort, DC-Optimierer, die Grenzen der DC- und AC-Nennleistung,
+    ' Technologie, Datenbankstand, Einspeiseregelung (Beschränkung), Montageort, DC-Optimierer, die Grenzen der DC- und AC-Nennleistung,
     ' Herstellerfilter, die Auswahlfelder, die das Kästchen eines Kriteriums freigibt, die Teilung der Seite und das Menü der Herstellerliste.
 
     Private ReadOnly Property m_listAlleWechselrichter As Galnelio.Controls.ListView
@@ -223,6 +223,18 @@ Partial Public Class UserFilterWechselrichter
     Private ReadOnly Property RbAkkukompatibelEgal As Galnelio.Controls.ComboBoxLanguage
         Get
             Return comboAkkukompatibel
+        End Get
+    End Property
+
+    Private ReadOnly Property lvArtikel As Galnelio.Controls.ListView
+        Get
+            Return lvListe
+        End Get
+    End Property
+
+    Private ReadOnly Property cbxBeschraenkung As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboEinspeiseregelung
         End Get
     End Property
 
