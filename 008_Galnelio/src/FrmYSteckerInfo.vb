@@ -20,7 +20,7 @@ Public Class FrmYSteckerInfo
     Public Overloads Sub init(ByVal V As Verschaltung)
 
         With V.StufeYStecker1.YSteckerStecker
-            Me.labYSTherstellerWert.Text = .Hersteller.getBeschreibung1
+            Me.labYSTherstellerWert.Text = .Hersteller
             ' Shows the description without its last five characters; a description shorter than
             ' five characters makes Substring throw.
             Me.labYSTtypWert.Text = .getBeschreibung1.Substring(0, .getBeschreibung1.Length - 5)

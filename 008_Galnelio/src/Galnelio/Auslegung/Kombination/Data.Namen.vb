@@ -54,6 +54,13 @@ Namespace Galnelio.Auslegung.Kombination
         ''' <summary>Die Kombination wurde von Hand nachbearbeitet (manuelle Nachverschaltung).</summary>
         Public Property ManuellBearbeitet As Boolean
 
+        ''' <summary>Die Performance Ratio der Kombination als Anteil (0,85 für 85 %).</summary>
+        Public ReadOnly Property PR As Double
+            Get
+                Return getPerformanceRatio_Prozent() / 100.0
+            End Get
+        End Property
+
     End Class
 
 End Namespace
