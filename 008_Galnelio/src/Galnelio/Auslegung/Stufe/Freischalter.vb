@@ -19,6 +19,21 @@ Namespace Galnelio.Auslegung.Stufe
                 Return Freischalter
             End Get
         End Property
+
+        ''' <summary>Der Artikel der Stufe als Liste (Nothing, solange kein Artikel gesetzt ist).</summary>
+        Public ReadOnly Property Items As List(Of Galnelio.Artikel.Freischalter)
+            Get
+                If Freischalter Is Nothing Then Return Nothing
+                Return New List(Of Galnelio.Artikel.Freischalter) From {Freischalter}
+            End Get
+        End Property
+
+        ''' <summary>Wie viele dieser Artikel die Stufe hat.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Anzahl
+            End Get
+        End Property
     End Class
 
 End Namespace

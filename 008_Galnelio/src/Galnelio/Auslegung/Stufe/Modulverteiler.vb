@@ -13,6 +13,21 @@ Namespace Galnelio.Auslegung.Stufe
                 Return Modulverteiler
             End Get
         End Property
+
+        ''' <summary>Der Artikel der Stufe als Liste (Nothing, solange kein Artikel gesetzt ist).</summary>
+        Public ReadOnly Property Items As List(Of Galnelio.Artikel.Modulverteiler)
+            Get
+                If Modulverteiler Is Nothing Then Return Nothing
+                Return New List(Of Galnelio.Artikel.Modulverteiler) From {Modulverteiler}
+            End Get
+        End Property
+
+        ''' <summary>Wie viele dieser Artikel die Stufe hat.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Anzahl
+            End Get
+        End Property
     End Class
 
 End Namespace
