@@ -161,6 +161,13 @@ Namespace Galnelio.Auslegung
             PVModul = p_Modul
         End Sub
 
+        ''' <summary>Die Verschaltung rechnet mit einem angepassten Leistungsfaktor (cos phi unter 1).</summary>
+        Public ReadOnly Property CosPhiAngepasst As Boolean
+            Get
+                Return VerschaltungsLeistungsfaktor_cosPhi < 1D
+            End Get
+        End Property
+
     End Class
 
 End Namespace
