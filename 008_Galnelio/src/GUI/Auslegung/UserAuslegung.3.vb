@@ -170,7 +170,7 @@ Partial Public Class UserAuslegung
                 ' Only power-stage or multi-tracker inverters are checked, once with True and once
                 ' with False. Each passing check marks the message ok.
                 For Each r As Verschaltung In CType(Me.m_KombinationsList(m_index), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
-                    If CType(r.Wechselrichter, PVscout.Artikel.Wechselrichter).isLeistungsStufen OrElse CType(r.Wechselrichter, PVscout.Artikel.Wechselrichter).isMultiTracker Then
+                    If CType(r.Wechselrichter, PVscout.Artikel.Wechselrichter).isLeistungsStufen OrElse CType(r.Wechselrichter, PVscout.Artikel.Wechselrichter).AnzahlMppTracker > 1 Then
                         If Me.ByMinMaxUmppPruefung(r, True, -1) Then
                             Me.writeInTextBox_ok(msg_SolarMaxUmppMin)
                         End If
