@@ -228,7 +228,7 @@ Partial Public Class UserMenuStrangverschaltung
                 Me.menuItemKabelansicht.Enabled = True
                 Me.menuItemStrangansicht.Enabled = False
 
-            Case Galnelio.Dachzeichnung.enumDachModus.STRANGVERSCHALTUNG_KABELPLAN
+            Case Galnelio.Dachzeichnung.enumDachModus.StrangverschaltungVekabelungsEbene
 
                 Me.menuItemKabelansicht.Enabled = False
                 Me.menuItemStrangansicht.Enabled = True

@@ -52,7 +52,7 @@ Namespace GUI.Auslegung
 
                 Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(holeDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 If daten IsNot Nothing Then
-                    Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.verschaltungAnsicht
+                    Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
                     m_DatenDachzeichung = daten
                     Me.roof_Strangverschaltung.SetzeDaten(m_DatenDachzeichung)
                     ' In this view the modules can be neither edited nor moved; only the wiring
@@ -114,19 +114,19 @@ Namespace GUI.Auslegung
             Me.roof_Strangverschaltung.Refresh()
 
             ' After wiring, the view always returns to string view, even if cable view was active.
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.verschaltungAnsicht
+            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
 
         End Sub
 
         Public Sub SetzeStrangverschaltungStringansicht()
 
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.verschaltungAnsicht
+            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
 
         End Sub
 
         Public Sub SetzeStrangverschaltungKabelansicht()
 
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.kabelAnsicht
+            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.StrangverschaltungVekabelungsEbene
 
         End Sub
 
