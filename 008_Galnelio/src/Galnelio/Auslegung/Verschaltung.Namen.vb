@@ -168,6 +168,17 @@ Namespace Galnelio.Auslegung
             End Get
         End Property
 
+        ''' <summary>Der Hersteller des PV-Moduls der Verschaltung (leer ohne Modul).</summary>
+        Public Function getHersteller() As String
+            If PVModul Is Nothing Then Return String.Empty
+            Return PVModul.Hersteller
+        End Function
+
+        ''' <summary>Die DC-Freischalter-Stufe der Verschaltung (Nothing ohne Freischalter).</summary>
+        Public Function getFirstFreischalter() As Galnelio.Auslegung.Stufe.Freischalter
+            Return DCFreischalterStufe
+        End Function
+
     End Class
 
 End Namespace
