@@ -98,6 +98,40 @@ Partial Public Class Item
         End Set
     End Property
 
+    ''' <summary>Setzt den Querschnitt der Leitung (den kleinsten, der die Grenzen einhält).</summary>
+    Public Sub setMinimalerQueschnittAC_AbUV_qmm(ByVal p_Querschnitt_qmm As Decimal)
+        KabelQuerschnitt_qmm = p_Querschnitt_qmm
+    End Sub
+
+    ' Die Setzer, mit denen ModPVscout.62 die Änderungen der Seite in die Leitung schreibt.
+    Public Sub setKabellaenge_m(ByVal p_Laenge_m As Decimal)
+        KabelLaenge_m = p_Laenge_m
+    End Sub
+
+    Public Sub setKabelverlegeart(ByVal p_Verlegeart As Galnelio.Typ.KabelVerlegeart)
+        KabelVerlegeart = p_Verlegeart
+    End Sub
+
+    Public Sub setKabelmaterial(ByVal p_Material As Galnelio.Typ.Kabelmaterial)
+        KabelMaterial = p_Material
+    End Sub
+
+    Public Sub setSpannungsabfallInProzent_UV(ByVal p_Spannungsabfall_prozent As Decimal)
+        Spannungsabfall_prozent = p_Spannungsabfall_prozent
+    End Sub
+
+    Public Function getKabellaenge_m() As Decimal
+        Return KabelLaenge_m
+    End Function
+
+    Public Function getMinimalerQueschnittAC_AbUV_qmm() As Decimal
+        Return KabelQuerschnitt_qmm
+    End Function
+
+    Public Function getKabelmaterial() As Galnelio.Typ.Kabelmaterial
+        Return KabelMaterial
+    End Function
+
 End Class
 
 End Namespace

@@ -117,6 +117,16 @@ Partial Public Class ItemWechselrichter
         End Set
     End Property
 
+    ''' <summary>Ordnet den Wechselrichter der Unterverteilung p_ID zu (-1: keiner).</summary>
+    Public Sub setAnschlussUVID_SolarCheck(ByVal p_ID As Integer)
+        Unterverteilung = p_ID
+    End Sub
+
+    ''' <summary>Die Unterverteilung, an der der Wechselrichter hängt (-1: keine).</summary>
+    Public Function getAnschlussUVID_SolarCheck() As Integer
+        Return Unterverteilung
+    End Function
+
 End Class
 
 End Namespace
