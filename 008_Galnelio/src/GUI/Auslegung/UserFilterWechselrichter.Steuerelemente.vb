@@ -61,7 +61,7 @@ Partial Public Class UserFilterWechselrichter
 
     ' Weitere Namen der Teile für dieselben Steuerelemente: Wechselrichter- und Herstellerliste,
     ' Auswahl der gespeicherten Filter (ihr Handler heißt comboFilterWaehlen_SelectedIndexChanged),
-    ' Technologie, Datenbankstand, Einspeiseregelung (Beschränkung), Montageort, DC-Optimierer, die Grenzen der DC- und AC-Nennleistung,
+    ' Technologie, Datenbankstand, Einspeiseregelung (Beschränkung), Stromspeicher-Tauglichkeit (Akkukompatibel), Montageort, DC-Optimierer, die Grenzen der DC- und AC-Nennleistung,
     ' Herstellerfilter, die Auswahlfelder, die das Kästchen eines Kriteriums freigibt, die Teilung der Seite und das Menü der Herstellerliste.
 
     Private ReadOnly Property m_listAlleWechselrichter As Galnelio.Controls.ListView
@@ -235,6 +235,12 @@ Partial Public Class UserFilterWechselrichter
     Private ReadOnly Property cbxBeschraenkung As Galnelio.Controls.ComboBoxLanguage
         Get
             Return comboEinspeiseregelung
+        End Get
+    End Property
+
+    Private ReadOnly Property ckbxStromspeicherTauglich As System.Windows.Forms.CheckBox
+        Get
+            Return cbAkkukompatibel
         End Get
     End Property
 
