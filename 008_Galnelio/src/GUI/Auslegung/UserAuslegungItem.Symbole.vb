@@ -9,6 +9,10 @@ Partial Public Class UserAuslegungItem
 
     Friend WithEvents tmrReset As New Timer
 
+    ' Hintergrund einer Zeile ohne Hervorhebung: Color.Empty setzt BackColor zurück, die Zeile
+    ' zeigt wieder den Hintergrund ihres Containers.
+    Protected Shared ReadOnly Highlighting_Default_Color As Color = Color.Empty
+
     ' Beschriftungen der Stufen; der Designer legt sie nicht an.
     Friend WithEvents lblInfo0 As New Galnelio.Controls.Label
     Friend WithEvents lblInfo1 As New Galnelio.Controls.Label
@@ -157,6 +161,32 @@ Partial Public Class UserAuslegungItem
         Get
             Return New Galnelio.Controls.PictureBox() {picStufe0, picStufe01, picStufe1, picStufe12, picStufe2, picStufe23, picStufe3, picStufe34, picStufe4, picStufe45, picStufe5}
         End Get
+    End Property
+
+    ' Die Farbe einer ganzen Leitung der Verkabelungszeile: jede Teilstrecke der Leitung wird in
+    ' dieser Farbe gezeichnet (wie beim Verlassen der hervorgehobenen Leitung).
+    Protected WriteOnly Property FarbeWRbisPV As Color
+        Set(value As Color)
+            faerbeVerkabelungWRbisDCTrennschalter(value)
+            faerbeVerkabelungDCTrennschalterbisMV1(value)
+            faerbeVerkabelungMV1bisMV2(value)
+            faerbeVerkabelungMV2bisPV(value)
+        End Set
+    End Property
+
+    Protected WriteOnly Property FarbeWRbisYStecker As Color
+        Set(value As Color)
+            faerbeVerkabelungWRbisDCTrennschalter(value)
+            faerbeVerkabelungDCTrennschalterbisMV1(value)
+            faerbeVerkabelungMV1bisMV2(value)
+            faerbeVerkabelungMV2bisYStecker(value)
+        End Set
+    End Property
+
+    Protected WriteOnly Property FarbeYSteckerbisPV As Color
+        Set(value As Color)
+            faerbeVerkabelungYSteckerbisPV(True, value)
+        End Set
     End Property
 
 #Region "Bausteine"

@@ -183,8 +183,8 @@ Partial Public Class UserMenuStrangverschaltung
 
         ' While the module grid is visible, the history items keep their current Enabled state.
         If Not p_modulrasterSichtbar Then
-            Me.menuItemHistoryBack.Enabled = p_menuItemHistoryBack_Enabled
-            Me.menuItemHistoryPre.Enabled = p_menuItemHistoryPre_Enabled
+            Me.menuItemZurueck.Enabled = p_menuItemHistoryBack_Enabled
+            Me.menuItemVorwaerts.Enabled = p_menuItemHistoryPre_Enabled
 
         End If
 
@@ -228,7 +228,7 @@ Partial Public Class UserMenuStrangverschaltung
                 Me.menuItemKabelansicht.Enabled = True
                 Me.menuItemStrangansicht.Enabled = False
 
-            Case Galnelio.Dachzeichnung.enumDachModus.STRANGVERSCHALTUNG_KABELPLAN
+            Case Galnelio.Dachzeichnung.enumDachModus.StrangverschaltungVekabelungsEbene
 
                 Me.menuItemKabelansicht.Enabled = False
                 Me.menuItemStrangansicht.Enabled = True
