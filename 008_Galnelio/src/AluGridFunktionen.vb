@@ -197,4 +197,44 @@ Friend Module AluGridFunktionen
 
 #End Region
 
+#Region "Bodenschienen"
+    ''' <summary>
+    ''' Legt die Bodenschienen des AluGrid: je Modulspalte eine Schiene in der Fuge links und
+    ''' rechts der Spalte (mittig im horizontalen Modulabstand), über die Höhe der Spalte. Fugen,
+    ''' die zwei Spalten teilen, bekommen eine Schiene; übereinanderliegende Stücke einer Fuge
+    ''' werden zu einer Schiene zusammengefasst (Strecke.bildeStrecken).
+    ''' Die Maße der Zeichnung sind in cm; Schienenbreite und Modulabstand kommen in m.
+    ''' </summary>
+    Public Sub setzeBodenschienen(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of ModulSpalte)), Schienenbreite_m As Single, HorizontalAbstand_m As Single, RoofElemente As Object, Skalierungsfaktor As Single)
+
+        If Schienen Is Nothing Then Schienen = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
+        If ModulSpaltenVonLinks Is Nothing Then Return
+
+        Dim breite_cm As Double = Schienenbreite_m * 100
+        Dim fuge_cm As Double = HorizontalAbstand_m * 100
+        ' Die linke Kante der Schiene je Fuge, gerundet, damit die gemeinsame Fuge zweier Spalten
+        ' nur einmal vorkommt. Beispiel: Spalten 0..100 cm und 102..202 cm mit 2 cm Fuge und 4 cm
+        ' Schiene ergeben Schienen bei -3, 99 und 201 cm.
+        Dim fugen As New SortedDictionary(Of Double, List(Of Strecke))
+
+        For Each spalten As List(Of ModulSpalte) In ModulSpaltenVonLinks.Values
+            For Each spalte As ModulSpalte In spalten
+                Dim oben_cm As Double = spalte.Y_Oben_mm / 10
+                Dim unten_cm As Double = spalte.Y_Unten_mm / 10
+                For Each x_cm As Double In New Double() {spalte.X_Links_mm / 10 - fuge_cm / 2 - breite_cm / 2, spalte.X_Rechts_mm / 10 + fuge_cm / 2 - breite_cm / 2}
+                    Dim schluessel As Double = System.Math.Round(x_cm, 2)
+                    If Not fugen.ContainsKey(schluessel) Then fugen.Add(schluessel, New List(Of Strecke))
+                    fugen(schluessel).Add(New Strecke(oben_cm, unten_cm))
+                Next
+            Next
+        Next
+
+        For Each kvp As KeyValuePair(Of Double, List(Of Strecke)) In fugen
+            For Each strk As Strecke In Strecke.bildeStrecken(kvp.Value)
+                Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(New PointF(CSng(kvp.Key), CSng(strk.Start)), Skalierungsfaktor, CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), New SizeF(CSng(breite_cm), CSng(strk.Laenge)), New List(Of Integer), enumArtDerSchiene.Bodenschiene)
+                Schienen.Add(schiene)
+            Next
+        Next
+    End Sub
+#End Region
 End Module

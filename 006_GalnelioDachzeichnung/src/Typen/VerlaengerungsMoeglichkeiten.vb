@@ -18,4 +18,7 @@ Public Enum VerlaengerungsMoeglichkeiten
     Nach_Links
     Nach_Rechts
     Nach_Links_und_Rechts
+    IN_ALLE_RICHTUNGEN
+    NACH_RECHTS_UND_UNTEN
+    NACH_LINKS_UND_OBEN
 End Enum

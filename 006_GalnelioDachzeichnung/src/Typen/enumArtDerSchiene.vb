@@ -36,4 +36,5 @@ Public Enum enumArtDerSchiene
     Stuetze
     Traverse
     Untergrund
+    Modultragschiene
 End Enum

@@ -112,7 +112,7 @@ Partial Public Class AluGrid100Plus
 
         ' The clamp depends on module thickness; if no clamp fits, the position is omitted rather
         ' than raising an error.
-        kl = Global.Calnovia.Montagesysteme.AluGrid100.AluGrid100Funktionen.getModulklemme(
+        kl = Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getModulklemme(
           CDbl(dz.PVModul.Dicke_mm))
 
         Dim pos As Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem = Nothing
@@ -140,7 +140,7 @@ Partial Public Class AluGrid100Plus
 
         anzahl = getAnzahlBefestigunsklammerModultragProfil(dz)
 
-        Befestigungsklammer_Modultragprofil = Global.Calnovia.Montagesysteme.AluGrid100.AluGrid100Funktionen.getBefestigungsKlammerModultragProfil
+        Befestigungsklammer_Modultragprofil = Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getBefestigungsKlammerModultragProfil
 
         Dim pos As Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem = Nothing
         If Not Befestigungsklammer_Modultragprofil Is Nothing Then
@@ -171,7 +171,7 @@ Partial Public Class AluGrid100Plus
 
         ' The profile depends on both tilt angle and module length; CInt rounds a fractional
         ' length to the nearest millimetre, ties to even.
-        sch = Global.Calnovia.Montagesysteme.AluGrid100.AluGrid100Funktionen.getModultragProfilAluGrid100Plus(winkel_grad, CInt(dz.PVModul.Laenge_mm))
+        sch = Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getModultragProfilAluGrid100Plus(winkel_grad, CInt(dz.PVModul.Laenge_mm))
 
         Dim pos As Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem = Nothing
 
@@ -221,7 +221,7 @@ Partial Public Class AluGrid100Plus
         ' AndAlso skips the profile lookup when the base check already fails.
         bZugelassen = MyBase.ModulFuerAluGrid100Zugelassen(value)
         ' für Alugrid100 Plus muss zusätzlich ein Modultragprofil passender Länge vorhanden sein
-        bZugelassen = bZugelassen AndAlso Global.Calnovia.Montagesysteme.AluGrid100.AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Laenge_mm(Global.Calnovia.Montagesysteme.AluGrid100.AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Artnum(Berechnungen.Aufstaenderungswinkel_Wert_Grad, CInt(value.Laenge_mm))) > 0
+        bZugelassen = bZugelassen AndAlso Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Laenge_mm(Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Artnum(Berechnungen.Aufstaenderungswinkel_Wert_Grad, CInt(value.Laenge_mm))) > 0
         Return bZugelassen
     End Function
 

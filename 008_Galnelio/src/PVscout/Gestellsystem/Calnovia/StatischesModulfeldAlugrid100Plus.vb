@@ -119,7 +119,7 @@ Public Class StatischesModulfeldAluGrid100Plus
         Dim modultraegerposXRechts As Single
         Dim modulAbmessung_m As SizeF
 
-        modulAbmessung_m = Me.Gestellsystem.get_ModulAbmessungEffektiv_m(False)
+        modulAbmessung_m = Me.Gestellsystem.ModulAbmessungEffektiv_m(False)
         ' The default profile height is half the effective module width in cm, e.g. 1.0 m gives 50
         ' cm. The article's length in mm / 10 replaces it when it is positive.
         profilHoehe_cm = CSng(modulAbmessung_m.Width * 0.5 * 100)
@@ -127,7 +127,7 @@ Public Class StatischesModulfeldAluGrid100Plus
             profilHoehe_cm = CSng(AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Laenge_mm(AluGrid100Funktionen.getModultragProfilAluGrid100Plus_Artnum(Me.Gestellsystem.Berechnungen.Aufstaenderungswinkel_Wert_Grad, CInt(Me.Gestellsystem.Modul.Laenge_mm))) / 10)
         End If
         ' Convert the vertical spacing from m to cm.
-        abstandTraeger_cm = CSng(Me.Gestellsystem.get_VertikalAbstand_m(False) * 100)
+        abstandTraeger_cm = CSng(Me.Gestellsystem.VertikalAbstand_m(False) * 100)
         traegerBreite_cm = CSng(Me.Gestellsystem.SchienenbreiteEindimensional_m * 100)
         modultraegersizeCM = New SizeF(traegerBreite_cm, profilHoehe_cm)
         listePositionen = New List(Of PointF)
