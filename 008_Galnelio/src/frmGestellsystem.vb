@@ -20,6 +20,14 @@ Public Class FrmGestellsystem
     Public PVModul As Galnelio.Artikel.PVModul
     Public ModulAusrichtungHochkant As Boolean
     Public Standort As Galnelio.Standort.Standort
+    ''' <summary>
+    ''' Die Dachzeichnung, für die das Gestellsystem gewählt wird (das aktuelle Dach, wie der Dialog es überall liest).
+    ''' </summary>
+    Public ReadOnly Property DatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return getAktuellesDach()
+        End Get
+    End Property
 
 
 #Region "Membervariablen"

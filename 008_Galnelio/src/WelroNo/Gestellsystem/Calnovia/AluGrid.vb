@@ -356,7 +356,7 @@ Partial Public Class AluGrid
 
         Dim ret As New List(Of IBillOfMaterialsItem)
         ' p_Dachzeichung must be a DatenDachzeichnung; any other type makes CType throw.
-        Dim dz As DatenDachzeichnung = CType(p_Dachzeichung, DatenDachzeichnung)
+        Dim dz As PVscout.Dachzeichnung.DatenDachzeichnung = CType(p_Dachzeichung, PVscout.Dachzeichnung.DatenDachzeichnung)
 
         allgemeineStuecklistenPositionenAlugrid(ret, dz)
 
