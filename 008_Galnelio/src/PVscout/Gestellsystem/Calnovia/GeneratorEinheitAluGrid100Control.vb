@@ -28,6 +28,13 @@ Public Class GeneratorEinheitAluGrid100Control
 
 #Region "Konstuktor(en)"
 
+    ''' <summary>
+    ''' Eine neue Einheit mit der nächsten Einheitennummer (wie die Einheiten der anderen Hersteller).
+    ''' </summary>
+    Public Sub New(ByVal pvmodule As IList(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal zusammenhaengendeElemente As IList(Of IList(Of Galnelio.Dachzeichnung.Controls.PVModul)))
+        Me.New(getNextID(), pvmodule, zusammenhaengendeElemente)
+    End Sub
+
     Public Sub New(ByVal id As Integer, _
                    ByVal pvmodule As IList(Of PVModul), _
                    ByVal zusammenhaengendeElemente As IList(Of IList(Of PVModul)))
