@@ -207,7 +207,7 @@ Namespace PVscout.Gestellsystem.SelraRio
 
                     If ModDatenbankSelraRio.getStuetzeZuPvModul(l_gewaehltesModul) Is Nothing Then
                         If p_WarnungAusgeben = True Then
-                            ModMsgBox.MsgBox(Sprache.getText("KeinSelraRioModulGewaehlt"), MsgBoxStyle.Information, "", 0UI, 0US, 0)
+                            ModMsgBox.MsgBox(Sprache.Sprache.getText("KeinSelraRioModulGewaehlt"), MsgBoxStyle.Information, "", 0UI, 0US, 0)
                         End If
 
                         If ModDatenbankSelraRio.getZuordnungStuetze().ContainsKey(ModPVscout.getDefaultPVModul().Artikelnummer) = True Then
