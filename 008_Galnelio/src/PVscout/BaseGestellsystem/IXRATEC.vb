@@ -151,6 +151,42 @@ Public Class IXRATEC
     End Property
 
     ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReLay (einlagig) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRelay() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReLayEinlagig
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReDuce (einlagig, Trapez) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstReduce() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReJect BA (Aufständerung Süd) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRejectBA() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReJectBaSuedAufstaenderung
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReLight (Aufständerung Ost-West) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRelight() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Liefert das verwendete Befestigungsmittel
     ''' </summary>
     ''' <value></value>
