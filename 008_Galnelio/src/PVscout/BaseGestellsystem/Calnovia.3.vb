@@ -405,20 +405,20 @@ Namespace PVscout.BaseGestellsystem
             Dim myT As Galnelio.Artikel.PVModul = Nothing
             ' TypeOf on Nothing is False. A missing module and a module of another type both
             ' return the list unchanged.
-            If Not TypeOf (r_DatenDachzeichnung.getModuleRef) Is Galnelio.Artikel.PVModul Then
+            If Not TypeOf (r_DatenDachzeichnung.PVModul) Is Galnelio.Artikel.PVModul Then
                 Return r_bill
             End If
-            myT = CType(r_DatenDachzeichnung.getModuleRef, Galnelio.Artikel.PVModul)
+            myT = CType(r_DatenDachzeichnung.PVModul, Galnelio.Artikel.PVModul)
 
             ' This checks this object's system, but the parts list below comes from
-            ' r_DatenDachzeichnung.getIGestellsystem(). So the items come from the drawing's
+            ' r_DatenDachzeichnung.Gestellsystem. So the items come from the drawing's
             ' system, not from m_IGestellsystem.
             If m_IGestellsystem Is Nothing Then
                 Return r_bill
             End If
 
             Dim myBill As List(Of Galnelio.[Interface].BillOfMaterials.IBillOfMaterialsItem) = _
-                CType(r_DatenDachzeichnung.getIGestellsystem(), Galnelio.[Interface].Gestellsystem.IGestellsystem).getStueckliste(r_DatenDachzeichnung)
+                CType(r_DatenDachzeichnung.Gestellsystem, Galnelio.[Interface].Gestellsystem.IGestellsystem).getStueckliste(r_DatenDachzeichnung)
 
             For Each item As Galnelio.[Interface].BillOfMaterials.IBillOfMaterialsItem In myBill
                 ' Every item must be a Galnelio.Stueckliste.BillOfMaterialsItem. Any other

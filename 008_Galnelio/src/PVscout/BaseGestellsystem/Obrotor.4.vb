@@ -21,14 +21,14 @@ Namespace PVscout.BaseGestellsystem
 
 
         ''' <summary>
-        ''' The first drawing whose dach_id matches wins. With no list, a negative ID or no match,
+        ''' The first drawing whose ID matches wins. With no list, a negative ID or no match,
         ''' r_bill is returned as passed, which may be Nothing.
         ''' </summary>
         Public Overloads Overrides Function berechneStueckliste(ByRef r_DachDaten As System.Collections.Generic.IList(Of Galnelio.Dachzeichnung.Data.Dachzeichnung), ByVal p_DachID As Integer, ByVal p_FeldID As Integer, ByRef r_bill As Galnelio.Stueckliste.BillOfMaterials) As Galnelio.Stueckliste.BillOfMaterials
             If r_DachDaten IsNot Nothing AndAlso p_FeldID >= 0 AndAlso p_DachID >= 0 Then
                 Dim o_dz As Galnelio.Dachzeichnung.Data.Dachzeichnung = Nothing
                 For Each persitentDz As Galnelio.Dachzeichnung.Data.Dachzeichnung In r_DachDaten
-                    If persitentDz.dach_id = p_DachID Then
+                    If persitentDz.ID = p_DachID Then
                         o_dz = persitentDz
                         Exit For
                     End If
@@ -52,9 +52,9 @@ Namespace PVscout.BaseGestellsystem
 
             Dim _PVModul As Galnelio.Artikel.PVModul = Nothing
 
-            ' Only a PVModul feature yields parts. Any other feature returns the bill unchanged.
-            If TypeOf r_DatenDachzeichnung.fw_ffl_features Is Galnelio.Artikel.PVModul Then
-                _PVModul = r_DatenDachzeichnung.fw_ffl_features
+            ' Only a PVModul yields parts. Any other module returns the bill unchanged.
+            If TypeOf r_DatenDachzeichnung.PVModul Is Galnelio.Artikel.PVModul Then
+                _PVModul = r_DatenDachzeichnung.PVModul
             Else
                 Return r_bill
             End If
@@ -67,10 +67,10 @@ Namespace PVscout.BaseGestellsystem
 
             ' The items come from the drawing's own rack system, not from m_IGestellsystem. The
             ' check above only decides whether anything is added.
-            elemente = DirectCast(r_DatenDachzeichnung.getGestellsystem(), IGestellsystem).getStueckliste(r_DatenDachzeichnung)
+            elemente = DirectCast(r_DatenDachzeichnung.Gestellsystem, IGestellsystem).getStueckliste(r_DatenDachzeichnung)
 
             For Each bomitem As IBillOfMaterialsItem In elemente
-                r_bill.hinzufuegen(bomitem)
+                r_bill.addItem(bomitem)
             Next
 
             Return r_bill
