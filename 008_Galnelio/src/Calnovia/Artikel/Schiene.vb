@@ -147,6 +147,13 @@ Namespace Calnovia.Artikel
         End Sub
 
         ''' <summary>
+        ''' Eine Kopie von p_Vorlage: die Artikeldaten und die eigenen Werte (Set, Stange, Länge, Schienentyp).
+        ''' </summary>
+        Public Sub New(ByVal p_Vorlage As Schiene)
+            Me.New(p_Vorlage, p_Vorlage.istEinSet, p_Vorlage.IstStange, p_Vorlage.SchienenLaenge_mm, p_Vorlage.Schienentyp)
+        End Sub
+
+        ''' <summary>
         ''' Equalses the specified obj A.
         ''' </summary>
         ''' <param name="objA">The obj A.</param>

@@ -239,7 +239,7 @@ Namespace PVscout.BaseGestellsystem
                   If r_DachDaten IsNot Nothing Then
                         Dim dbDachzeichnung As Global.PVscout.Dachzeichnung.DatenDachzeichnung = Nothing
                         For Each dbDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung In r_DachDaten
-                              If dbDZ.DatenDachzeichnungID = p_DachID Then
+                              If dbDZ.ID = p_DachID Then
                                     ' With duplicate IDs only the first match is used. CType
                                     ' throws if that roof is not a DatenDachzeichnung.
                                     dbDachzeichnung = CType(dbDZ, Global.PVscout.Dachzeichnung.DatenDachzeichnung)
