@@ -162,22 +162,22 @@ Public Class GeneratorEinheitAluGrid100Control
         m_UntererNachbar = findeEinheit(m_ID_UntererNachbar, einheiten)
     End Sub
 
-    Public Overrides Function getData(ByVal pvmodule As System.Collections.Generic.IEnumerable(Of Dachzeichnung.Data.PVModul)) As Dachzeichnung.Data.IGeneratoreinheit
+    Public Overrides Function getData(ByVal pvmodule As System.Collections.Generic.IEnumerable(Of Galnelio.Dachzeichnung.Data.PVModul)) As Galnelio.Dachzeichnung.Data.IGeneratoreinheit
 
-        Dim moduleData As New List(Of Dachzeichnung.Data.PVModul)
+        Dim moduleData As New List(Of Galnelio.Dachzeichnung.Data.PVModul)
         For Each PVModul In PV_Module
-            Dim dataModule As Dachzeichnung.Data.PVModul = findeModul(PVModul, pvmodule)
+            Dim dataModule As Galnelio.Dachzeichnung.Data.PVModul = findeModul(PVModul, pvmodule)
             moduleData.Add(dataModule)
         Next
 
-        Dim zusammenhaengendeElementeData As New List(Of IList(Of Dachzeichnung.Data.PVModul))
+        Dim zusammenhaengendeElementeData As New List(Of IList(Of Galnelio.Dachzeichnung.Data.PVModul))
 
         For Each Zeile In ZusammengehoerigeElemente
-            zusammenhaengendeElementeData.Add(New List(Of Dachzeichnung.Data.PVModul))
+            zusammenhaengendeElementeData.Add(New List(Of Galnelio.Dachzeichnung.Data.PVModul))
             For Each Element In Zeile
                 ' Each element goes into the row added last, so the saved rows keep the order and
                 ' grouping of ZusammengehoerigeElemente.
-                DirectCast(zusammenhaengendeElementeData(zusammenhaengendeElementeData.Count - 1), List(Of Dachzeichnung.Data.PVModul)).Add(findeModul(Element, pvmodule))
+                DirectCast(zusammenhaengendeElementeData(zusammenhaengendeElementeData.Count - 1), List(Of Galnelio.Dachzeichnung.Data.PVModul)).Add(findeModul(Element, pvmodule))
             Next
         Next
 
@@ -197,11 +197,11 @@ Public Class GeneratorEinheitAluGrid100Control
         Return data
     End Function
 
-    Private Function findeModul(ByVal pvmodul As PVModul, ByVal pvmodule As IEnumerable(Of Dachzeichnung.Data.PVModul)) As Dachzeichnung.Data.PVModul
-        Dim modul As Dachzeichnung.Data.PVModul = Nothing
+    Private Function findeModul(ByVal pvmodul As PVModul, ByVal pvmodule As IEnumerable(Of Galnelio.Dachzeichnung.Data.PVModul)) As Galnelio.Dachzeichnung.Data.PVModul
+        Dim modul As Galnelio.Dachzeichnung.Data.PVModul = Nothing
         ' The first data module within tolerance wins, so two modules closer together than the
         ' tolerance can be confused.
-        For Each pvmodul_data As Dachzeichnung.Data.PVModul In pvmodule
+        For Each pvmodul_data As Galnelio.Dachzeichnung.Data.PVModul In pvmodule
             If entsprechen_Module_einander(pvmodul, pvmodul_data) Then
                 modul = pvmodul_data
                 Exit For

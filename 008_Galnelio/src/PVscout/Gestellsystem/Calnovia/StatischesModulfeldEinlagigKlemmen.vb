@@ -88,7 +88,7 @@ Namespace PVscout.Gestellsystem.Calnovia
     ''' Extends rails beyond the modules on the given side, then recomputes fastening points from
     ''' all matching structures near the field and rechecks the overhang.
     ''' </summary>
-    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Typ.Richtung)
+    Public Overrides Sub schienenVerlaengern(ByVal p_Modul As PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
       Dim refModulfeld As ModulField
       Dim DKAlleVorhanden As List(Of Dachkonstruktion)
       Dim ObereReihe As List(Of PVModul)
