@@ -376,7 +376,7 @@ Namespace PVscout.Gestellsystem.MiveTro
             'Endklemmen eintragen
             If lEndklemmeAnzahl > 0 Then
                 ' A missing end clamp article leaves the clamps out of the list without any error.
-                Dim l_Endklemme As Artikel.Artikel = getEndKlemme(Modul)
+                Dim l_Endklemme As Galnelio.Artikel.Artikel = getEndKlemme(Modul)
                 If Not l_Endklemme Is Nothing Then
                     lListe.Add(New Stueckliste.BillOfMaterialsItem(-1, lEndklemmeAnzahl, 1, l_Endklemme, l_Dachzeichung.ID))
                 End If
@@ -389,7 +389,7 @@ Namespace PVscout.Gestellsystem.MiveTro
             If lMittelklemmeAnzahl > 0 Then
                 ' A missing middle clamp article leaves the clamps out of the list in the same
                 ' way.
-                Dim mittelKlemme As Artikel.Artikel = getMittelKlemme(Modul)
+                Dim mittelKlemme As Galnelio.Artikel.Artikel = getMittelKlemme(Modul)
                 If Not mittelKlemme Is Nothing Then
                     lListe.Add(New Stueckliste.BillOfMaterialsItem(-1, lMittelklemmeAnzahl, 1, mittelKlemme, l_Dachzeichung.ID))
                 End If
