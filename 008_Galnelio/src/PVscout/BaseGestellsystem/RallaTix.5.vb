@@ -112,7 +112,7 @@ Partial Public Class RallaTix
 
         For Each it As Galnelio.Dachzeichnung.Data.Item In p_ListeSchienen
             Dim listeIProfil As New List(Of IProfil)
-            listeIProfil = getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
+            listeIProfil = SchienenzuschnittCalnovia.getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
 
             ' A rail cut into n pieces needs n - 1 connectors; 3 pieces add 2. Only one counter is
             ' raised, the base-rail one taking priority. Both counters only grow here and are
@@ -142,7 +142,7 @@ Partial Public Class RallaTix
         Dim wechseln As Boolean = False
         For Each it As Galnelio.Dachzeichnung.Data.Item In p_ListeSchienen
             Dim listeIProfil As List(Of IProfil)
-            listeIProfil = getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
+            listeIProfil = SchienenzuschnittCalnovia.getSchienenzuschnitt(konvertiereRailOderCrossrailZuIProfil(it), p_nurStangenWare, c_minimaleSchienenLaenge, p_BevorzugteSchiene)
 
             ' With p_WechselErlaubt the sort alternates per rail: ascending for the 1st, 3rd, …
             ' rail and descending for the others. wechseln flips after sorting, so those same
