@@ -269,8 +269,8 @@ Namespace PVscout.BaseGestellsystem
                                 GewuenschteStangenLaengeFuerStuecklistenBerechnung_m = CDec(reader.ReadString())
 
                             Case GetType(Global.Calnovia.Typ.Befestigungsmittel).Name
-                                Befestigungsmittel = New Global.Calnovia.Typ.Befestigungsmittel()
-                                Befestigungsmittel.ReadXml(reader)
+                                m_CalnoviaDacheindeckung = New Global.Calnovia.Typ.Befestigungsmittel()
+                                m_CalnoviaDacheindeckung.ReadXml(reader)
 
                             Case c_XML_HAKENVARIANTE
                                 ' The saved text must match a member name of Haken.Variante
