@@ -1422,6 +1422,25 @@ Partial Public Class Velterex
 #End Region ' XML serialization
 
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Eine Kopie von p_Vorlage: alle Felder dieser Klasse und ihrer Basisklassen werden
+    ''' übernommen (wie MemberwiseClone; Artikel und Typen bleiben dieselben Objekte).
+    ''' </summary>
+    Public Sub New(ByVal p_Vorlage As Velterex)
+        Me.New()
+        Dim typ As System.Type = GetType(Velterex)
+        Do While typ IsNot Nothing AndAlso typ IsNot GetType(Object)
+            For Each feld As System.Reflection.FieldInfo In typ.GetFields(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.DeclaredOnly)
+                feld.SetValue(Me, feld.GetValue(p_Vorlage))
+            Next
+            typ = typ.BaseType
+        Loop
+    End Sub
+
     ''' <summary>
     ''' Kopie
     ''' </summary>
