@@ -113,7 +113,7 @@ Partial Public Class AluGrid100Plus
         ' The clamp depends on module thickness; if no clamp fits, the position is omitted rather
         ' than raising an error.
         kl = Global.PVscout.Gestellsystem.Calnovia.AluGrid100Funktionen.getModulklemme(
-          CDbl(dz.PVModul.Dicke_mm))
+          CDbl(CType(dz.PVModul, Galnelio.Artikel.PVModul).Dicke_mm))
 
         Dim pos As Galnelio.Interface.BillOfMaterials.IBillOfMaterialsItem = Nothing
 
