@@ -26,8 +26,8 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Private Sub init_roof(ByRef frmMain As FrmMain)
         Try
-            Me.frmDachzeichnung.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
-            Me.frmDachzeichnung.Dachelemente.Enabled = True
+            Me.Roof1.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+            Me.Roof1.RoofElemente.Enabled = True
             Me.Visible = True
             Me.Text = ""
             Me.MinWidth = 608
@@ -89,8 +89,8 @@ Partial Public Class UserDachZeichnung
     Public ReadOnly Property AktuelleAnzahlModule() As Integer
         Get
             ' A missing module list counts as zero modules rather than failing.
-            If Me.frmDachzeichnung.Dachelemente.ListePVModule IsNot Nothing Then
-                Return Me.frmDachzeichnung.Dachelemente.ListePVModule.Count
+            If Me.Roof1.RoofElemente.ListePVModule IsNot Nothing Then
+                Return Me.Roof1.RoofElemente.ListePVModule.Count
             End If
             Return 0
         End Get
@@ -104,7 +104,7 @@ Partial Public Class UserDachZeichnung
     Private Sub SetzeStrangverschaltungZurueck()
         ' The list must not be Nothing here, because For Each over Nothing throws, unlike
         ' AktuelleAnzahlModule, which checks for it.
-        For Each pvm As PVModul In Me.frmDachzeichnung.Dachelemente.ListePVModule
+        For Each pvm As PVModul In Me.Roof1.RoofElemente.ListePVModule
             ' Clears the string assignment of every placed module, so all modules must be wired to
             ' strings again after an undo.
             pvm.DCStrangNummer = Nothing
@@ -132,15 +132,15 @@ Partial Public Class UserDachZeichnung
 #Region "Ansicht verändern"
 
     Public Sub AktiviereAnsichtModulEbene(ByVal sender As Object, ByVal e As EventArgs)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.Modulebene)
+        Me.Roof1.RoofElemente.DachModus = enumDachModus.Modulebene
     End Sub
 
     Public Sub AktiviereAnsichtGestellsystemEbene(ByVal sender As Object, ByVal e As EventArgs)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.GestellsystemEbene)
+        Me.Roof1.RoofElemente.DachModus = enumDachModus.GestellsystemEbene
     End Sub
 
     Public Sub AktiviereAnsichtSeitenAnsicht(ByVal sender As Object, ByVal e As EventArgs)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.Seitenansicht)
+        Me.Roof1.RoofElemente.DachModus = enumDachModus.Seitenansicht
     End Sub
 #End Region
 
@@ -149,8 +149,8 @@ Partial Public Class UserDachZeichnung
     ''' view, so callers end up in Gestellebene even if another view was active.
     ''' </summary>
     Public Sub StatikAnpassen()
-        Me.frmDachzeichnung.Dachelemente.ProjektelementeNachVeraenderungAnpassen(False, True)
-        Me.frmDachzeichnung.Dachelemente.SetzeAnsicht(enumDachModus.GestellsystemEbene)
+        Me.Roof1.RoofElemente.ProjektelementeNachVeraenderungAnpassen(False, True)
+        Me.Roof1.RoofElemente.DachModus = enumDachModus.GestellsystemEbene
 
     End Sub
 
@@ -161,11 +161,11 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Public Sub ZiegelRaster(ByRef r_RasterWirdAngezeigt As Boolean)
 
-        If Me.frmDachzeichnung.RasterAnzeigen Then
-            Me.frmDachzeichnung.Dachelemente.RasterAusblenden(Me, Nothing)
+        If Me.Roof1.ZiegelRaster Then
+            Me.Roof1.RoofElemente.HideZiegelRaster(Me, Nothing)
             r_RasterWirdAngezeigt = False
         Else
-            Me.frmDachzeichnung.Dachelemente.RasterEinblenden(Me, Nothing)
+            Me.Roof1.RoofElemente.ShowZiegelRaster(Me, Nothing)
             r_RasterWirdAngezeigt = True
         End If
 
