@@ -224,7 +224,7 @@ Partial Public Class UserDachZeichnung
     ''' <remarks></remarks>
     Private Sub Roof1_addModuleNichtVoll(sender As Object, e As EventArgs)
         ' The project is marked as changed before listeners are told about the partial row.
-        setzeProjektGeaendert()
+        setProjektGeaendert()
         RaiseEvent addModuleNichtVoll(sender, e)
     End Sub
 
@@ -235,7 +235,7 @@ Partial Public Class UserDachZeichnung
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub Roof1_addModuleVoll(sender As Object, e As EventArgs)
-        setzeProjektGeaendert()
+        setProjektGeaendert()
         RaiseEvent addModuleVoll(sender, e)
     End Sub
     Private Sub Roof1_FehlerMeldungChanged(fehlermeldung As Galnelio.Controls.StatusMonitor.Message, chanelID As Integer, showFehlermeldung As Boolean, allways As Boolean)
@@ -268,7 +268,7 @@ Partial Public Class UserDachZeichnung
             ' The waiting status is set before the row is added and cleared only after AddModulRow
             ' returns.
             RaiseEvent eventWaitingStatusChanged(True)
-            setzeProjektGeaendert()
+            setProjektGeaendert()
 
             Roof1.Zeichnung.AddModulRow(False, Nothing, -1.0F)
 
@@ -282,7 +282,7 @@ Partial Public Class UserDachZeichnung
     Private Sub buModuleAddLaengs_Click(sender As Object, e As EventArgs)
         Try
             RaiseEvent eventWaitingStatusChanged(True)
-            setzeProjektGeaendert()
+            setProjektGeaendert()
             Roof1.Zeichnung.AddModulRow(True, Nothing, -1.0F)
 
             RaiseEvent eventWaitingStatusChanged(False)

@@ -20,11 +20,6 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
-    ''' <summary>Merkt im Projekt, dass es seit dem letzten Speichern geändert wurde (Module in der Zeichnung gesetzt oder entfernt).</summary>
-    Private Sub setzeProjektGeaendert()
-        Global.ModPVscout.g_projekt.Geaendert = True
-    End Sub
-
     ''' <summary>So viele Schritte halten die Listen zum Rückgängigmachen und Wiederholen höchstens (Verlauf.MaxSchritte).</summary>
     Private ReadOnly Property CMaxZurueckSchritte As Integer
         Get

@@ -132,7 +132,7 @@ Partial Public Class UserPVSpeicherPraesentation
 
         Dim myTuple As Tuple(Of Collections.Generic.Dictionary(Of String, Collections.Generic.List(Of Double)), Collections.Generic.Dictionary(Of String, Collections.Generic.List(Of Double))) = ModPVscout.getWetterDatenFuenfZehnMinutenWerteFuerMehereDaecher(ModPVscout.getDachInfoListe())
 
-        Dim myList As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo) = CType(ModPVscout.getUebergabeParameter(False), Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen).m_ListeDachInfo
+        Dim myList As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo) = CType(ModPVscout.UebergabeParamKombinationMehrereDaecher(False), Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen).m_ListeDachInfo
 
         ' Project values are stored in percent; 95 becomes 0.95.
         Dim myLadewirkungsgrad As Double = CDbl(ModPVscout.g_projekt.m_Ladewirkungsgrad / 100D)
