@@ -205,7 +205,7 @@ Partial Public Class FrmAuswahlModul
             For Each modul As PVModul In PVModulList
                 ' Object.Equals also works when no manufacturer is selected; inactive modules are
                 ' never listed.
-                If Object.Equals(Me.comboModulhersteller.SelectedItem, modul.Hersteller) AndAlso modul.IstAktiv Then
+                If Object.Equals(Me.comboModulhersteller.SelectedItem, modul.Hersteller) AndAlso modul.Aktiv Then
                     Me.comboModul.Items.Add(modul)
                 End If
                 zaehler += 1
