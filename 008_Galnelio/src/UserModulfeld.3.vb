@@ -189,14 +189,14 @@ Partial Public Class UserModulfeld
                 laenge_m = CSng(tbLaengeNachAnzahl.Text)
 
                 If Not dachZeichnungControl.Dachzeichnung.PVModul Is Nothing Then
-                    ' Modules per row are the length divided by the module width DimX_m, rounded
-                    ' to the nearest whole number. For example, 10 m with DimX_m 1.7 gives 5.88,
+                    ' Modules per row are the length divided by the module width (Breite_mm in m), rounded
+                    ' to the nearest whole number. For example, 10 m with a width of 1.7 m gives 5.88,
                     ' so 6 modules covering 10.2 m, more than the entered length. If Modul is
                     ' Nothing or not a PVModul, the count stays 0.
                     If TypeOf dachZeichnungControl.Dachzeichnung.PVModul Is PVModul Then
 
                         ' Anzahl der Module in einer Reihe
-                        anzahlModule = CInt(laenge_m / CSng(CType(dachZeichnungControl.Dachzeichnung.PVModul, PVModul).DimX_m))
+                        anzahlModule = CInt(laenge_m / CSng(CType(dachZeichnungControl.Dachzeichnung.PVModul, PVModul).Breite_mm / 1000))
 
                         If TypeOf dachZeichnungControl.Dachzeichnung.Data Is DatenDachzeichnung Then
                             CType(dachZeichnungControl.Dachzeichnung.Data, DatenDachzeichnung).HatUebergreifendeGruppe()

@@ -19,6 +19,9 @@ Namespace Galnelio.PVGenerator
             Return l_Rahmen.ToArray()
         End Function
 
+        ''' <summary>Ob die Wahl der Datenbank (NurEigenePVModule) im Filterdialog angehakt ist.</summary>
+        Public Property UseDatenbank As Boolean
+
     End Class
 
 End Namespace
