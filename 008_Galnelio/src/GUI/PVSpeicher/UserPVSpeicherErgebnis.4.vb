@@ -124,7 +124,7 @@ Partial Public Class UserPVSpeicherErgebnis
 
                 Me.txtAnlageErtrag.Visible = True
                 ' Dividing by 1000 shows the kWh total in thousands, e.g. 5400 kWh becomes 5.4.
-                Me.txtAnlageErtrag.Text = CStr(Galnelio.Auslegung.Kombination.Data.getGesamtertrag_kWh(Me.m_KombinationMitAkkuList.Item(m_index), False) / 1000)
+                Me.txtAnlageErtrag.Text = CStr(Me.m_KombinationMitAkkuList.Item(m_index).getGesamtErtrag_kWh(False) / 1000)
 
                 Me.txtAnlageErtragMitAkku.Visible = True
                 Me.txtAnlageErtragMitAkku.Text = CStr(Galnelio.Auslegung.Kombination.Data.getGesamtErtrag_PVStrom_kWh(Me.m_KombinationMitAkkuList.Item(m_index), True) / 1000)
