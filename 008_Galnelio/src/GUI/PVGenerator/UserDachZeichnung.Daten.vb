@@ -46,5 +46,10 @@ Partial Class UserDachZeichnung
         Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
     End Sub
 
+    ''' <summary>Zeichnet das Dach neu, nachdem das Gestellsystem berechnet wurde.</summary>
+    Private Sub aktualisiereDarstellung()
+        Me.Roof1.Refresh()
+    End Sub
+
 End Class
 End Namespace
