@@ -55,7 +55,7 @@ Partial Public Class UserGestellsystemMiveTro
 
 #Region "Methods"
 
-    Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem
+    Public Function erstelleGestellsystemVonGUI(ByVal p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements Galnelio.IUserGestellsystemTyp.erstelleGestellsystemVonGUI
         Dim l_MiveTroGestellsystem As New PVscout.BaseGestellsystem.MiveTro
 
         Dim l_DatenDZ As DatenDachzeichnung = CType(DatenDachzeichnung.getInstanz(), DatenDachzeichnung)
@@ -98,7 +98,7 @@ Partial Public Class UserGestellsystemMiveTro
             l_SonderbefestigungUndZiegelEntfernen = Me.chkSonderbefestigung.Checked
             ' Items that are not GestellBelegung are ignored, so occupancy stays 1.
             If Me.cbGestellBelegung.SelectedItem IsNot Nothing AndAlso TypeOf Me.cbGestellBelegung.SelectedItem Is GestellBelegung Then
-                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).ID
+                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).getValue()
             End If
         ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.gbAufstaenderung.Enabled Then
             l_Ausrichtung = CInt(Me.Parent.nudAusrichtung.Value)
@@ -225,7 +225,7 @@ Partial Public Class UserGestellsystemMiveTro
 
     Private Sub initGestellbelegung()
         Me.cbGestellBelegung.ResetText()
-        For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegungen(3), GestellBelegung())
+        For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegung(3), GestellBelegung())
             Me.cbGestellBelegung.Items.Add(l_GestellBelegung)
         Next
         If Me.cbGestellBelegung.Items.Count <= 0 Then Return
@@ -252,12 +252,12 @@ Partial Public Class UserGestellsystemMiveTro
             ' preselected, so SelectedItem can stay Nothing.
             If l_Schraube Is Nothing Then Continue For
             If Not l_Schraube.IstAuSortiment Then Continue For
-            If l_Schraube.SchraubenArt <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
+            If l_Schraube.Schraubentyp <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
             Me.cbSchrauben.Items.Add(l_Schraube)
         Next
     End Sub
 
-    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer)
+    Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
 
     End Sub
 

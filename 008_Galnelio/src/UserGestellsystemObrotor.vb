@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemObrotor
         ' default.
         If gestell Is Nothing Then
             gestell = New PVscout.BaseGestellsystem.Obrotor
-            gestell.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            gestell.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         bFlachdach = False
@@ -33,11 +33,11 @@ Partial Public Class UserGestellsystemObrotor
         ' The first matching flag wins; with no flag set, the first list entry is chosen.
         If gestell.IstAufstaenderung Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG
-        ElseIf gestell.IstOstWest Then
+        ElseIf gestell.istAufstaenderungOstWest Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST
         ElseIf gestell.IstTrapezHF Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
-        ElseIf gestell.IstTrapezQF Then
+        ElseIf gestell.istGestellTrapezQF Then
             cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF
         Else
             cbxGestellsystem.SelectedIndex = 0
@@ -144,14 +144,14 @@ Partial Public Class UserGestellsystemObrotor
 
         ' Valid tilt is 1 to 90. Outside that range, the current drawing's tilt is used if it is
         ' above 1, otherwise the standard tilt. On any exception the field shows "unbekannt".
-        If gestell.Neigungswinkel < 1 Or gestell.Neigungswinkel > 90 Then
+        If gestell.SonnenEinfallwinkel_grad < 1 Or gestell.SonnenEinfallwinkel_grad > 90 Then
 
             Try
 
-                If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel > 1 Then
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.Neigungswinkel
+                If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                 Else
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.StandardNeigungswinkel
+                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 End If
 
             Catch ex As Exception
@@ -159,7 +159,7 @@ Partial Public Class UserGestellsystemObrotor
             End Try
 
         Else
-            Me.Elternform.napNeigungswinkel.Value = gestell.Neigungswinkel
+            Me.Elternform.napNeigungswinkel.Value = gestell.SonnenEinfallwinkel_grad
         End If
 
         If ModPVscout.ExpertenModus Then

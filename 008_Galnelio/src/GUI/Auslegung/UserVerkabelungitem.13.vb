@@ -37,7 +37,7 @@ Partial Public Class UserVerkabelungitem
             ' Only one run stays highlighted: the previous region is set back to normal before its
             ' slot is replaced.
             If Me.m_reset IsNot Nothing Then
-                Me.m_reset.setNormal()
+                Me.m_reset.now()
             End If
 
             ' The region remembers the matching MouseLeave handler so it can undo this highlight
@@ -98,7 +98,7 @@ Partial Public Class UserVerkabelungitem
                 Me.Parent.Focus()
             End If
             If Me.m_reset IsNot Nothing Then
-                Me.m_reset.setNormal()
+                Me.m_reset.now()
             End If
 
             Me.m_reset = New resetRegion(sender, e, AddressOf openVerkabelungMV2bisPV_MouseLeave)
@@ -149,7 +149,7 @@ Partial Public Class UserVerkabelungitem
                         ' types are always listed.
                         If strecke.Streckentyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             If strecke.Stecker = Galnelio.Typ.Stecker.STECKER Then
-                                spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Querschnitt) & ""
+                                spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
                                 ' i counts listed entries only. With Count = 3, entries 0 and 1
                                 ' get the separator and the third does not.
                                 If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
@@ -165,7 +165,7 @@ Partial Public Class UserVerkabelungitem
                                 spannungsabfallText = String.Empty
                             End If
                         Else
-                            spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Querschnitt) & ""
+                            spannungsabfallText = spannungsabfallText & nummerText & Galnelio.Sprache.Texte.getText("") & "" & strecke.Kabel.Bezeichnung & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Laenge) & "" & Galnelio.Sprache.Texte.getText("") & "" & CStr(strecke.Kabel.Nennquerschnitt_mm2) & ""
                             If i < Me.m_Verschaltung.Verkabelung.Leitungswege(p_StartId.ToString).Count - 1 Then
                                 spannungsabfallText = spannungsabfallText & ""
                             End If
