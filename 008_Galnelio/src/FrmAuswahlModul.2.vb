@@ -53,7 +53,7 @@ Partial Public Class FrmAuswahlModul
             groesse = 0
             ' Frame height is 34 when the GarleRen record has "-" or an empty ID string, otherwise
             ' 40, which also covers a module without a GarleRen record.
-            If aktModulGarleren IsNot Nothing AndAlso (aktModulGarleren.IDString = "-" OrElse aktModulGarleren.IDString = "") Then
+            If aktModulGarleren IsNot Nothing AndAlso (aktModulGarleren.ID = "-" OrElse aktModulGarleren.ID = "") Then
                 groesse = 34
             Else
                 groesse = 40
@@ -93,7 +93,7 @@ Partial Public Class FrmAuswahlModul
 
             sb.Append(ModLanguage.GetString("Label_Profilhoehe"))
             sb.Append(": ")
-            If aktModulGarleren IsNot Nothing AndAlso (aktModulGarleren.IDString = "-" OrElse aktModulGarleren.IDString = "") Then
+            If aktModulGarleren IsNot Nothing AndAlso (aktModulGarleren.ID = "-" OrElse aktModulGarleren.ID = "") Then
                 sb.Append("")
             Else
                 sb.Append("")
@@ -104,7 +104,7 @@ Partial Public Class FrmAuswahlModul
             sb.Append(" ")
             ' The last line stays without a value when no GarleRen record was found.
             If aktModulGarleren IsNot Nothing Then
-                sb.Append(aktModulGarleren.IDString)
+                sb.Append(aktModulGarleren.ID)
             End If
 
             toolTipText = sb.ToString()

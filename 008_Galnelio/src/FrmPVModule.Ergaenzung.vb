@@ -34,4 +34,16 @@ Partial Public Class FrmPVModule
         Return 0D
     End Function
 
+    ''' <summary>Zeigt den Dialog modal über dem Fenster, das ihn anfordert (Menü der Datenbankeigenschaften im Hauptfenster).</summary>
+    Public Sub DialogAnzeigen(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.ShowDialog(TryCast(sender, System.Windows.Forms.IWin32Window))
+    End Sub
+
+    ''' <summary>Die eigenen PV-Module, die der Dialog bearbeitet hat.</summary>
+    Public ReadOnly Property PVModulListe As List(Of Galnelio.Artikel.PVModul)
+        Get
+            Return Me.m_PVModuleListBenutzer
+        End Get
+    End Property
+
 End Class

@@ -25,4 +25,16 @@ Partial Public Class FrmPVSpeicher
         Return getText("Kapazitaet")
     End Function
 
+    ''' <summary>Zeigt den Dialog modal über dem Fenster, das ihn anfordert (Menü der Datenbankeigenschaften im Hauptfenster).</summary>
+    Public Sub DialogAnzeigen(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.ShowDialog(TryCast(sender, System.Windows.Forms.IWin32Window))
+    End Sub
+
+    ''' <summary>Die eigenen PV-Speicher, die der Dialog bearbeitet hat.</summary>
+    Public ReadOnly Property Akkuliste As List(Of Galnelio.Artikel.PvSpeicher)
+        Get
+            Return Me.m_PVSpeicherListBenutzer
+        End Get
+    End Property
+
 End Class

@@ -21,12 +21,12 @@ Partial Public Class UserDachZeichnung
     Private Sub WarnungenIxraTecAusgeben(ByVal p_dz As DatenDachzeichnung)
         Dim v_statusmonitorIxraTec As Objekt
 
-        If Not PVscout.getGestellsystem(p_dz) Is Nothing Then
-            If PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ OrElse
-                PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ OrElse
-                PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG OrElse
-                PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_RELAY_EINLAGIG OrElse
-                PVscout.getGestellsystem(p_dz.Gestell) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
+        If Not p_dz.Gestell Is Nothing Then
+            If GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem) = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ OrElse
+                GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem) = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ OrElse
+                GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem) = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG OrElse
+                GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem) = GestellsystemManager.IXRATEC_RELAY_EINLAGIG OrElse
+                GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
 
                 v_statusmonitorIxraTec = New Objekt(Message.WARNUNG_IXRATEC_KEINESTATIK_BERECHNUNG_MOEGLICH,
                                                    Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
@@ -61,8 +61,8 @@ Partial Public Class UserDachZeichnung
         Dim v_warnmessageNachweisBefestiger As Objekt
         Dim v_warnmessageNachweisSchiene As Objekt
 
-        If Not PVscout.getGestellsystem(p_dz) Is Nothing AndAlso
-            TypeOf (PVscout.getGestellsystem(p_dz)) Is BasisGestellObrotor AndAlso
+        If Not p_dz.Gestell Is Nothing AndAlso
+            TypeOf (p_dz.Gestell) Is BasisGestellObrotor AndAlso
             p_dz.Dachart = Dachart.FLACHDACH Then
 
             v_summeFreiflaeche = 0
@@ -135,7 +135,7 @@ Partial Public Class UserDachZeichnung
             Catch ex As Exception
             End Try
 
-        ElseIf TypeOf (PVscout.getGestellsystem(p_dz)) Is BasisGestellObrotor AndAlso
+        ElseIf TypeOf (p_dz.Gestell) Is BasisGestellObrotor AndAlso
             p_dz.Dachart <> Dachart.FLACHDACH Then
 
             v_warnmessageNachweisNeigung = New Objekt(Message.WARNUNG_OBROTOR_NACHWEIS_NEIGUNG, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
@@ -166,8 +166,8 @@ Partial Public Class UserDachZeichnung
             ' shows or clears it. On pitched roofs it applies only to the two Mach1 elevated
             ' types.
             v_warnmessageDachneigung = New Objekt(Message.WARNUNG_OBROTOR_DACHNEIGUNG, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
-            If (TypeOf (PVscout.getGestellsystem(p_dz)) Is Mach1SuedAufstaenderung OrElse
-                TypeOf (PVscout.getGestellsystem(p_dz)) Is Mach1FastWestAufstaenderungOstWest) AndAlso
+            If (TypeOf (p_dz.Gestell) Is Mach1SuedAufstaenderung OrElse
+                TypeOf (p_dz.Gestell) Is Mach1FastWestAufstaenderungOstWest) AndAlso
                 (getMaxNeigung(p_dz) > 5 OrElse getMaxNeigung(p_dz) < -5) Then
                 getFromMainFrame.zeigeWarning(v_warnmessageDachneigung)
             Else
@@ -202,8 +202,8 @@ Partial Public Class UserDachZeichnung
             Else
                 Return False
             End If
-        ElseIf Not dz Is Nothing AndAlso Not PVscout.getGestellsystem(dz) Is Nothing AndAlso
-            TypeOf (PVscout.getGestellsystem(dz)) Is PlanKlemmsystem AndAlso
+        ElseIf Not dz Is Nothing AndAlso Not dz.Gestell Is Nothing AndAlso
+            TypeOf (dz.Gestell) Is PlanKlemmsystem AndAlso
             Not r.ListePVModule Is Nothing AndAlso r.ListePVModule.Count > 1 AndAlso
             Not r.ListeSchienen Is Nothing AndAlso r.ListeSchienen.Count > 1 Then
 
@@ -226,7 +226,7 @@ Partial Public Class UserDachZeichnung
     End Function
 
     Private Function getBerechnungsmodus(p_dz As DatenDachzeichnung) As BerechnungsModus
-        Return PVscout.getGestellsystem(p_dz.Gestell).BerechnungsModus
+        Return GestellsystemManager.getGestellsystemTyp(p_dz.BaseGestellsystem).BerechnungsModus
     End Function
 
 #Region "Gestell"
