@@ -4,9 +4,9 @@ Namespace Obrotor.Modul
 ''' incomplete data never blocks. Only Obrotor mounting systems are restricted.
 ''' </summary>
 Module PVModulzulassung
-    Public modulrahmen_msg As Object
-    Public modulabmessungen_msg As Object
-    Public moduldicke_msg As Object
+    Public modulrahmen_msg As Galnelio.Controls.StatusMonitor.Objekt
+    Public modulabmessungen_msg As Galnelio.Controls.StatusMonitor.Objekt
+    Public moduldicke_msg As Galnelio.Controls.StatusMonitor.Objekt
 
     ''' <summary>
     ''' The three warnings are built once here. The checks below neither set nor show them.
