@@ -109,8 +109,8 @@ Namespace LANDANEX.Modulfeld
                 For Each lst As List(Of ModulSpalte) In Me.ModulSpaltenVonLinks.Values
                     For Each ms As ModulSpalte In lst
                         ' Two middle clamps per joint between neighbouring modules. A single
-                        ' module adds none; an Anzahl of 0 would subtract two.
-                        ret += ((ms.Anzahl) - 1) * 2
+                        ' module adds none; an AnzahlElemente of 0 would subtract two.
+                        ret += ((ms.AnzahlElemente) - 1) * 2
                     Next
                 Next
                 Return ret

@@ -250,10 +250,10 @@ Partial Public Class Zweilagig
     Public Overrides Sub setzeGestellsystem()
         Try
             'Falls noch keine Dehnungsfuge vorhanden, eine setzen.
-            If (Me.Einstellungen IsNot Nothing) AndAlso (Me.Einstellungen.Dehnungsfuge Is Nothing) Then
+            If (Me.Gestellsystem IsNot Nothing) AndAlso (Me.Gestellsystem.Dehnungsfuge Is Nothing) Then
                 ' A default expansion joint is created only when none exists, so a joint the user
                 ' already set is kept.
-                Me.Einstellungen.Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, True, 50, 50, 12000, 12000)
+                Me.Gestellsystem.Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, True, 50, 50, 12000, 12000)
             End If
             '----------------------------------------------
             ' Listen leeren
