@@ -66,7 +66,7 @@ Namespace Renvotro.Modulfeld
             Get
                 ' DirectCast throws InvalidCastException if the base frame system is of another
                 ' type.
-                Return DirectCast(MyBase.Gestellsystem, Renvotro.Gestellsystem.TritonOstWestAufstaenderung)
+                Return DirectCast(Me.DatenZeichnung.Gestellsystem, Renvotro.Gestellsystem.TritonOstWestAufstaenderung)
             End Get
         End Property
 

@@ -240,14 +240,14 @@ Namespace welvinex.Modulfeld
 
 		Public Shadows ReadOnly Property Gestellsystem As PVscout.Gestellsystem.welvinex.WasefixEinlegeSystemVertikal
 			Get
-				Return CType(MyBase.Gestellsystem, PVscout.Gestellsystem.welvinex.WasefixEinlegeSystemVertikal)
+				Return CType(Me.DatenZeichnung.Gestellsystem, PVscout.Gestellsystem.welvinex.WasefixEinlegeSystemVertikal)
 			End Get
 
 		End Property
 
 		Public Shadows ReadOnly Property HakenProQm As Double
 			Get
-				Return MyBase.HakenProQm
+				Return Me.getHakenProQmTheoretisch()
 			End Get
 		End Property
 
