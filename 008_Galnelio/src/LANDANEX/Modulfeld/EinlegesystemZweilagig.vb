@@ -263,7 +263,7 @@ Partial Public Class EinlegesystemZweilagig
 
     Public ReadOnly Property Gestellsystem() As LANDANEX.Gestellsystem.EinlegesystemZweilagig
         Get
-            Return Me.GestellsystemObjekt
+            Return CType(Me.DatenZeichnung.Gestellsystem, LANDANEX.Gestellsystem.EinlegesystemZweilagig)
         End Get
     End Property
 

@@ -249,7 +249,7 @@ Namespace RALLATIX.Modulfeld
 
         Public ReadOnly Property Gestellsystem() As Global.PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem
             Get
-                Return DirectCast(COMPONENTS.getItem(GUID), Global.PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)
+                Return DirectCast(Me.DatenZeichnung.Gestellsystem, Global.PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)
             End Get
         End Property
 

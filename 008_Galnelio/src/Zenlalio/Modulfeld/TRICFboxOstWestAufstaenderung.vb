@@ -104,7 +104,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     ''' <remarks></remarks>
     Public ReadOnly Property Gestellsystem() As PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung
         Get
-            Return CType(GestellsystemIn, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung)
+            Return CType(Me.DatenZeichnung.Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung)
         End Get
     End Property
 

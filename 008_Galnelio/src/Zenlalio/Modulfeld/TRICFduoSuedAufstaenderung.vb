@@ -225,7 +225,7 @@ Namespace Zenlalio.Modulfeld
         Public ReadOnly Property Gestellsystem() As PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung
             Get
                 'Typprüfung bereits in New()
-                Return Me.BasisTyp
+                Return CType(Me.DatenZeichnung.Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung)
             End Get
         End Property
 #End Region

@@ -211,7 +211,7 @@ Namespace welvinex.Modulfeld
         Public ReadOnly Property Gestellsystem As Global.PVscout.Gestellsystem.welvinex.SewafixEinlegeSystemHorizontal
             Get
                 ' This is Nothing when the base rack system is of another type.
-                Return TryCast(Me.RoofElemente.BaseGestellsystem, Global.PVscout.Gestellsystem.welvinex.SewafixEinlegeSystemHorizontal)
+                Return TryCast(Me.DatenZeichnung.Gestellsystem, Global.PVscout.Gestellsystem.welvinex.SewafixEinlegeSystemHorizontal)
             End Get
         End Property
 
