@@ -59,13 +59,13 @@ Partial Public Class TRICFboxSuedAufstaenderung
             Dim ballastOhne_kg As Double = 0
             Dim ballastMit_kg As Double = 0
 
-            Dim ballast_kg As Double = Gestellsystem.getBallast_kg(PV.Bereich, mitRueckwand, Dachelemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
+            Dim ballast_kg As Double = Gestellsystem.getBallast_kg(PV.Bereich, mitRueckwand, RoofElemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
             ' Only the variant that matches mitRueckwand is computed. The other stays 0, so it
             ' never raises that variant's running maximum below.
             If mitRueckwand Then
-                ballastMit_kg = Gestellsystem.getBallast_kg(PV.Bereich, True, Dachelemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
+                ballastMit_kg = Gestellsystem.getBallast_kg(PV.Bereich, True, RoofElemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
             Else
-                ballastOhne_kg = Gestellsystem.getBallast_kg(PV.Bereich, False, Dachelemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
+                ballastOhne_kg = Gestellsystem.getBallast_kg(PV.Bereich, False, RoofElemente.parentRoof.Gebaeudehoehe / 1000, Gestellsystem.Windlastzone, Gestellsystem.Schneelastzone, Gestellsystem.Gelaendekategorie, anzahlStützen, anzahlModule)
             End If
 
             ' The maxima only grow and are not reset in this method. Normal panels keep the
