@@ -59,8 +59,8 @@ Partial Public Class FrmPVSpeicher
                         RaiseEvent schreibeWechselrichterInMelvaTo(Me, Me.m_WechselrichterListMelvaTo)
 
                         Me.setStatus(Me.m_toString.Invoke(""))
-                        Me.userRegisterkarten.SelectTab("")
-                        Me.setControl(Nothing)
+                        Me.userRegisterkarten.aktiviereRegisterkarte("")
+                        Me.schreibeWerte(Nothing)
 
                     End If
 
@@ -82,8 +82,8 @@ Partial Public Class FrmPVSpeicher
                     ' Cleared so the next save is treated as a new entry again.
                     m_aktuelzuEditierendesPVSpeicher = Nothing
 
-                    Me.userRegisterkarten.SelectTab("")
-                    Me.setControl(Nothing)
+                    Me.userRegisterkarten.aktiviereRegisterkarte("")
+                    Me.schreibeWerte(Nothing)
 
                 End If
 
@@ -107,7 +107,7 @@ Partial Public Class FrmPVSpeicher
 
         ' m_aktuelzuEditierendesPVSpeicher is not cleared here, so a later save still replaces
         ' that entry.
-        Me.setControl(Nothing)
+        Me.schreibeWerte(Nothing)
 
     End Sub
 
@@ -121,7 +121,7 @@ Partial Public Class FrmPVSpeicher
 
         ' Fields are loaded from the default first, then the manufacturer, type and module names
         ' are emptied, so only the technical values are taken over.
-        Me.setControl(Me.m_defaultPVspeicher)
+        Me.schreibeWerte(Me.m_defaultPVspeicher)
 
         Me.txtHersteller.Text = String.Empty
         Me.txtTypenbezeichnung.Text = String.Empty
@@ -142,7 +142,7 @@ Partial Public Class FrmPVSpeicher
     Public Sub StarteSuche(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The search runs over the MelvaTo catalogue list, not the user list. Entries are converted
         ' to Artikel for the generic search and back again for the list view.
-        Dim ergebnis As List(Of Galnelio.Artikel.Artikel) = DirectCast(Me.checkSearch, UserpartArtikelsuche).Suche(Me.m_PVSpeicherListMelvaTo.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModPVscout.ConvertPVSpeicherToArtikel))
+        Dim ergebnis As List(Of Galnelio.Artikel.Artikel) = DirectCast(Me.upSuche, UserpartArtikelsuche).Suche(Me.m_PVSpeicherListMelvaTo.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModPVscout.ConvertPVSpeicherToArtikel))
         Me.fillListViewCopy(ergebnis.ConvertAll(Of Galnelio.Artikel.PvSpeicher)(AddressOf ModPVscout.ConvertArtikelToPVSpeicher))
     End Sub
 
@@ -154,7 +154,7 @@ Partial Public Class FrmPVSpeicher
     ''' <remarks></remarks>
     Public Sub SucheKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Enter Then
-            Me.btSuchen_Click(Me, Nothing)
+            Me.StarteSuche(Me, Nothing)
         End If
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         If Gestellsystem Is Nothing Then
             ' Neues Gestellsystem mit dem Modul des Formulars anlegen
             Gestellsystem = New PVscout.BaseGestellsystem.Calnovia(DirectCast(Me.ParentForm, FrmGestellsystem).PVModul)
-            Gestellsystem.SonnenEinfallwinkelGrad = p_SonnenEinfallwinkelGrad
+            Gestellsystem.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
         End If
 
         ' The type list is filled first, because assigning SelectedItem only takes effect for an
@@ -87,7 +87,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         '### Hakenvariante auswählen ###
-        If Gestellsystem.IstKlickTop Then
+        If Gestellsystem.KlickTop Then
             Me.ComboBoxHakenVariante.SelectedItem = Calnovia.Artikel.Haken.Variante.KlickTop
         Else
             Me.ComboBoxHakenVariante.SelectedItem = Gestellsystem.HakenVariante
@@ -164,7 +164,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         ' The layouts are filled before the saved layout is searched for, so the search runs
         ' against the current list.
-        Me.GestellBelegungenFuellen()
+        Me.initGestellbelegung()
 
         '### Gestellbelegung auswählen ###
         If Gestellsystem.GestellBelegung IsNot Nothing Then
@@ -234,22 +234,22 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         End If
 
         '### Neigungswinkel setzen ###
-        If Gestellsystem.Neigungswinkel < 1 Or Gestellsystem.Neigungswinkel > 90 Then
+        If Gestellsystem.SonnenEinfallwinkel_grad < 1 Or Gestellsystem.SonnenEinfallwinkel_grad > 90 Then
             Try
                 ' A tilt outside 1 to 90 counts as unset. The project's tilt is used only if it is
                 ' above 1, so a tilt of exactly 1 falls back to the preset.
                 If AktuellesProjekt IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem.Neigungswinkel > 1 Then
-                    DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
                 Else
-                    DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(Voreinstellung.Neigungswinkel)
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch exp As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec("Konnte Gestellauslastung nicht berechnen")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("Konnte Gestellauslastung nicht berechnen")
             End Try
         Else
             ' NumericUpDown.Value throws ArgumentOutOfRangeException for a value outside its
             ' Minimum and Maximum.
-            DirectCast(Me.ParentForm, FrmGestellsystem).NumNeigungswinkel.Value = CDec(Gestellsystem.Neigungswinkel)
+            DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(Gestellsystem.SonnenEinfallwinkel_grad)
         End If
 
         ' SingleFix always disables the screw. For other types the checkbox changes only when an

@@ -8,7 +8,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Sub initSchienen()
         ' Zeige mögliche oder bereits zugeordnete Trägerschienen an
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
-        datenDachzeichnung = g_projekt.AktiverBauabschnitt.Dachzeichnung.AktiveDachzeichnung.Daten()
+        datenDachzeichnung = ModPVscout.getAktuellesDach()
         comboSchienen.Items.Clear()
         comboSchienen.Enabled = True
         grpSchienen.Enabled = True
@@ -52,19 +52,19 @@ Partial Public Class UserGestellsystemIXRATEC
             ' Case expressions are tested left to right and stop at the first match, so the
             ' Nothing check must stay first, before getPVModulrahmen is called on the module. A
             ' missing or unknown frame offers every clamp system.
-            Case p_PVModul Is Nothing, Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.getPVModulrahmen, p_PVModul.getPVModulrahmen Is Nothing
+            Case p_PVModul Is Nothing, Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen, p_PVModul.ModulRahmen Is Nothing
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsysteme
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsysteme
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
-            Case Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.getPVModulrahmen
+            Case Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmen
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsystemeRahmen
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
-            Case p_PVModul.getPVModulrahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS, p_PVModul.getPVModulrahmen.ToString = ""
+            Case p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS, p_PVModul.ModulRahmen.ToString = ""
                 Dim klemmtyp As IXRATEC.Typ.Klemmsystem
-                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getListeKlemmsystemeRahmenlos
+                For Each klemmtyp In IXRATEC.Typ.Klemmsystem.getKlemmsystemeRahmenlos
                     comboModulKlemmen.Items.Add(klemmtyp)
                 Next
         End Select
@@ -77,7 +77,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Function getSpannweiteSchienenTyp(ByVal p_schienenTyp As IXRATEC.Typ.Schienentyp)
         ' Dachebene die über bleibende oder wegnehmen von Schienen entscheiden
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
-        datenDachzeichnung = g_projekt.AktiverBauabschnitt.Dachzeichnung.AktiveDachzeichnung.Daten()
+        datenDachzeichnung = ModPVscout.getAktuellesDach()
 
         ' Standort auf Bereich prüfen um Schneelast und Winddruck zu prüfen (zu niedrig lastklasse)
         ' Windlast und Schnelast aus Standort holen, ggf. später aus Ballast holen

@@ -51,6 +51,35 @@ Namespace Galnelio
             Return DefaultStandortID
         End Function
 
+        ''' <summary>
+        ''' Die Wetterdaten des Vorgabe-Standorts: die Datei des Standardstandorts (DefaultStandortDateiName),
+        ''' ob eine eingestellt ist und ob eine Datei (mit oder ohne Pfad und Endung) sie ist.
+        ''' </summary>
+        Public Function hasDefaultWetterdatenFilename() As Boolean
+            Return Not String.IsNullOrEmpty(DefaultStandortDateiName)
+        End Function
+
+        Public Function getDefaultWetterdatenFilename() As String
+            Return DefaultStandortDateiName
+        End Function
+
+        Public Function isDefaultWetterdatenFilename(ByVal p_Datei As String) As Boolean
+            If String.IsNullOrEmpty(p_Datei) OrElse String.IsNullOrEmpty(DefaultStandortDateiName) Then Return False
+            Return String.Equals(System.IO.Path.GetFileNameWithoutExtension(p_Datei), System.IO.Path.GetFileNameWithoutExtension(DefaultStandortDateiName), StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        ''' <summary>Das Standard-PV-Modul (DefaultPVM) unter dem Namen der Modulauswahl.</summary>
+        Public ReadOnly Property g_CatalogPVModule As Galnelio.Artikel.PVModul
+            Get
+                Return DefaultPVM
+            End Get
+        End Property
+
+        ''' <summary>Der Umsatzsteuersatz in Prozent (Mehrwertsteuer_prozent).</summary>
+        Public Function getUmsatzsteuersatz() As Decimal
+            Return Mehrwertsteuer_prozent
+        End Function
+
         Public Function getStandort(ByVal p_Standardwert As String) As String
             If String.IsNullOrEmpty(DefaultStandortDateiName) Then Return p_Standardwert
             Return DefaultStandortDateiName
@@ -150,6 +179,60 @@ Namespace Galnelio
         End Property
 
         Public Property WIN32_PROXY_Domain As String
+
+        ''' <summary>
+        ''' Die sechs Spalten des CSV-Stücklistenexports in ihrer Reihenfolge (die Textschlüssel der Spalten 1 bis 6)
+        ''' und das Trennzeichen, unter den Namen, unter denen ModPVscout.14 sie liest.
+        ''' </summary>
+        Public ReadOnly Property ZeichenkombinationAnfang As String
+            Get
+                Return StuecklisteSpalte1
+            End Get
+        End Property
+
+        Public ReadOnly Property Menge As String
+            Get
+                Return StuecklisteSpalte2
+            End Get
+        End Property
+
+        Public ReadOnly Property Einheit As String
+            Get
+                Return StuecklisteSpalte3
+            End Get
+        End Property
+
+        Public ReadOnly Property Beschreibung As String
+            Get
+                Return StuecklisteSpalte4
+            End Get
+        End Property
+
+        Public ReadOnly Property Leistung As String
+            Get
+                Return StuecklisteSpalte5
+            End Get
+        End Property
+
+        Public ReadOnly Property ArtikelgruppeCSVExport As String
+            Get
+                Return StuecklisteSpalte6
+            End Get
+        End Property
+
+        Public ReadOnly Property DecimalnummerCSVExport As String
+            Get
+                Return StandardTrennzeichenStueckliste
+            End Get
+        End Property
+
+        ''' <summary>Der Ordner der Anwenderdaten (mit Trennzeichen am Ende), in dem die Einstellungen und die lokalen Datenbanken liegen.</summary>
+        Public Function getPath() As String
+            Return GetPfad()
+        End Function
+
+        ''' <summary>Der Expertenmodus der PV-Modulauswahl (gespeicherter Filter als Vorgabe); ohne Einstellung aus.</summary>
+        Public Property ExpertenMode As Boolean
 
     End Class
 End Namespace

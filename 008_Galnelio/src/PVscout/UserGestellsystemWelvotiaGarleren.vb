@@ -2,7 +2,6 @@ Imports Galnelio
 
 Imports PVscout.Dachzeichnung
 
-Namespace PVscout
 Partial Public Class UserGestellsystemWelvotiaGarleren
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
@@ -166,7 +165,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
         ' Clearing first keeps repeated init calls from adding duplicate entries.
         coTraufschuerze.Items.Clear()
 
-        For Each p_Traufschuerze As Welvotia.Typ.Traufschuerze In Welvotia.Typ.GetTraufschuerzen()
+        For Each p_Traufschuerze As Welvotia.Typ.Traufschuerze In Welvotia.Typ.Traufschuerze.getItems()
 
             coTraufschuerze.Items.Add(p_Traufschuerze)
 
@@ -178,7 +177,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
         coTraufSchuerzenZuschnitten.Items.Clear()
 
-        For Each p_Ueberholzung As Welvotia.Typ.TraufSchuerzeZuschnitt In Welvotia.Typ.GetTraufSchuerzeZuschnitte()
+        For Each p_Ueberholzung As Welvotia.Typ.TraufSchuerzeZuschnitt In Welvotia.Typ.TraufSchuerzeZuschnitt.getItems()
 
             coTraufSchuerzenZuschnitten.Items.Add(p_Ueberholzung)
 
@@ -190,7 +189,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
         cbOberflaeche.Items.Clear()
 
-        For Each p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche In Welvotia.Typ.GetGarlerenOberflaechen()
+        For Each p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche In Welvotia.Typ.GarlerenOberflaeche.getItems()
 
             cbOberflaeche.Items.Add(p_Oberflaeche)
 
@@ -219,11 +218,11 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     ''' stores the form reference and does not move the control. Calls through a base-typed
     ''' reference still reach Control.Parent.
     ''' </summary>
-    Public Shadows Property Parent() As PVscout.FrmGestellsystem
+    Public Shadows Property Parent() As FrmGestellsystem Implements Galnelio.IUserGestellsystemTyp.Parent
         Get
             Return Me.m_Parent
         End Get
-        Set(ByVal value As PVscout.FrmGestellsystem)
+        Set(ByVal value As FrmGestellsystem)
             Me.m_Parent = value
         End Set
     End Property
@@ -261,4 +260,3 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
     End Sub
 
 End Class
-End Namespace

@@ -83,6 +83,13 @@ Namespace PVscout.Gestellsystem.IXRATEC
 			End Set
 		End Property
 
+		''' <summary>
+		''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+		''' </summary>
+		Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+			Me.Modul = p_PVModul
+		End Sub
+
 		Property Winddruck_kN_pro_m2 As Decimal
 			Get
 				Return m_Winddruck_kN_pro_m2
@@ -163,6 +170,25 @@ Namespace PVscout.Gestellsystem.IXRATEC
 		Overridable ReadOnly Property Aufstaenderungswinkel_Grad As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.Aufstaenderungswinkel_Grad
 			Get
 				Return Decimal.Zero
+			End Get
+		End Property
+
+		''' <summary>
+		''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+		''' </summary>
+		Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+			Get
+				Return CInt(Me.Aufstaenderungswinkel_Grad)
+			End Get
+		End Property
+
+		''' <summary>
+		''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+		''' </summary>
+		Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+			Get
+				If Me.Modul Is Nothing Then Return 0
+				Return CDbl(Me.getModulHoehe_m(True)) * 1000
 			End Get
 		End Property
 
@@ -430,7 +456,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
 		'Hakenmenge je Quadratmeter ausgeben
 
-		Function getHakenProQm(ByVal p_MaterialArt As Galnelio.Typ.Materialart) As Decimal Implements Galnelio.Interface.Gestellsystem.IGestellsystem.getHakenProQm
+		Function getHakenProQm(ByVal p_MaterialArt As Galnelio.Typ.Materialart) As Decimal
 
 			Dim summe As Double = 0
 

@@ -51,6 +51,13 @@ Namespace PVscout.Gestellsystem.Minovio
                 m_Modul = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' Übernimmt das für das Dach gewählte Modul in das Gestellsystem.
+        ''' </summary>
+        Public Sub setzePVModulNamen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
         Private m_Modul As Galnelio.Artikel.PVModul
         Protected Const c_XML_ELEMENT_MODUL As String = "Modul"
 
@@ -115,6 +122,25 @@ Namespace PVscout.Gestellsystem.Minovio
                 ' A value of 0 degrees means the modules lie in the roof plane. Subclasses with
                 ' tilted modules override this.
                 Return 0D
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Neigung der Module gegen das Dach: der Aufständerungswinkel des Gestellsystems.
+        ''' </summary>
+        Public ReadOnly Property NeigungWinkel_Grad As Integer Implements Galnelio.Interface.Gestellsystem.IGestellsystem.NeigungWinkel_Grad
+            Get
+                Return CInt(Me.Aufstaenderungswinkel_Grad)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Länge des geneigten Moduls in mm (hochkant), aus der die Dachzeichnung die senkrechte Höhe der Module bestimmt.
+        ''' </summary>
+        Public ReadOnly Property GesamtHoehe_mm As Double Implements Galnelio.Interface.Gestellsystem.IGestellsystem.GesamtHoehe_mm
+            Get
+                If Me.Modul Is Nothing Then Return 0
+                Return CDbl(Me.getModulHoehe_m(True)) * 1000
             End Get
         End Property
 
@@ -232,7 +258,7 @@ Namespace PVscout.Gestellsystem.Minovio
             Return l_Stueckliste
         End Function
 
-        Public Function getHakenProQm() As Decimal Implements IGestellsystem.getHakenProQm
+        Public Function getHakenProQm() As Decimal
             Dim l_Haken As Double = 0.0
             Return l_Haken
         End Function
