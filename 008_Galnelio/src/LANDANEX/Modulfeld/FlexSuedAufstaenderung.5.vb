@@ -93,6 +93,59 @@ Namespace LANDANEX.Modulfeld
 
         End Property
 
+        ''' <summary>
+        ''' Kanten der Dachfläche in mm, an denen die Zonenstreifen anliegen.
+        ''' </summary>
+        Private Structure Dachkanten
+            Dim Links_mm As Double
+            Dim Rechts_mm As Double
+            Dim Oben_mm As Double
+            Dim Unten_mm As Double
+        End Structure
+
+        ''' <summary>
+        ''' Länge und Tiefe der Dachfläche und Gebäudehöhe in mm, aus denen die Zonenstreifen berechnet werden.
+        ''' </summary>
+        Private Structure Gebaeudemasse
+            Dim Laenge_mm As Double
+            Dim Breite_mm As Double
+            Dim Hoehe_mm As Double
+        End Structure
+
+        Private ReadOnly Property Dachflaeche As Dachkanten
+            Get
+                Return New Dachkanten With {.Links_mm = Me.RoofElemente.RoofLeft_mm, .Rechts_mm = Me.RoofElemente.Roofright_mm,
+                                            .Oben_mm = Me.RoofElemente.RoofTop_mm, .Unten_mm = Me.RoofElemente.RoofBottom_mm}
+            End Get
+        End Property
+
+        Private ReadOnly Property Gebaeude As Gebaeudemasse
+            Get
+                Return New Gebaeudemasse With {.Laenge_mm = Me.RoofElemente.Roofright_mm - Me.RoofElemente.RoofLeft_mm,
+                                               .Breite_mm = Me.RoofElemente.RoofBottom_mm - Me.RoofElemente.RoofTop_mm,
+                                               .Hoehe_mm = Me.DatenZeichnung.Gebaeudehoehe}
+            End Get
+        End Property
+
+        ' Randstreifen (L1), Zwischenstreifen (L2) und nördliche Randtiefe (L4)
+        Private ReadOnly Property Randbreite_m As Double
+            Get
+                Return getL1_m()
+            End Get
+        End Property
+
+        Private ReadOnly Property Zwischenbreite_m As Double
+            Get
+                Return getL2_m()
+            End Get
+        End Property
+
+        Private ReadOnly Property RandtiefeNord_m As Double
+            Get
+                Return getL4_m()
+            End Get
+        End Property
+
         Private ReadOnly Property RandbereichObenUnten As Double
             Get
                 Return Me.Gestellsystem.GesetReihendistanz

@@ -7,6 +7,58 @@ Partial Public Class TritonSuedAufstaenderung
     Inherits PVscout.Gestellsystem.StatischesModulfeld
 
 #Region "Variablen"
+    ''' <summary>
+    ''' Kanten der Dachfläche in mm, an denen die Zonenstreifen anliegen.
+    ''' </summary>
+    Private Structure Grenzen
+        Dim Links_mm As Double
+        Dim Rechts_mm As Double
+        Dim Oben_mm As Double
+        Dim Unten_mm As Double
+    End Structure
+
+    ''' <summary>
+    ''' Maße, aus denen die Zonenstreifen berechnet werden: Länge und Tiefe der Dachfläche und Gebäudehöhe in mm.
+    ''' </summary>
+    Private Structure Zonenmasse
+        Dim AnzahlModule_Feld As Double
+        Dim wertModulausrichtung As Double
+        Dim Gebaeudehoehe_mm As Double
+    End Structure
+
+    Private ReadOnly Property Feldgrenzen As Grenzen
+        Get
+            Return New Grenzen With {.Links_mm = Me.RoofElemente.RoofLeft_mm, .Rechts_mm = Me.RoofElemente.Roofright_mm,
+                                     .Oben_mm = Me.RoofElemente.RoofTop_mm, .Unten_mm = Me.RoofElemente.RoofBottom_mm}
+        End Get
+    End Property
+
+    Private ReadOnly Property Randbedingungen As Zonenmasse
+        Get
+            Return New Zonenmasse With {.AnzahlModule_Feld = Me.RoofElemente.Roofright_mm - Me.RoofElemente.RoofLeft_mm,
+                                        .wertModulausrichtung = Me.RoofElemente.RoofBottom_mm - Me.RoofElemente.RoofTop_mm,
+                                        .Gebaeudehoehe_mm = Me.DatenZeichnung.Gebaeudehoehe}
+        End Get
+    End Property
+
+    ' Randstreifen (L1), Zwischenstreifen (L2) und nördliche Randtiefe (L4)
+    Private ReadOnly Property StreifenbreiteL_m As Double
+        Get
+            Return getL1_m()
+        End Get
+    End Property
+
+    Private ReadOnly Property StreifenbreiteS7_m As Double
+        Get
+            Return getL2_m()
+        End Get
+    End Property
+
+    Private ReadOnly Property StreifenbreiteC4_m As Double
+        Get
+            Return getL4_m()
+        End Get
+    End Property
 #End Region
 
 #Region "Funktionen"
