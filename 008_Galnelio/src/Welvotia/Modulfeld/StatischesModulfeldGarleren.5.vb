@@ -25,7 +25,7 @@ Namespace Welvotia.Modulfeld
             Dim neuerBuegel As Buegel = New Buegel(neueBuegelposition, _
                                                    Me.RoofElemente.GetFactor(), _
                                                    Me.RoofElemente, _
-                                                   New SizeF(Me.GarlerenDaten.PVModulGroesse.Width * 100, Me.GarlerenDaten.PVModulGroesse.Height * 100), _
+                                                   New SizeF(Me.Gestellsystem.ModulAbmessungEffektiv_m(Me.ModulausrichtungHochkant).Width * 100, Me.Gestellsystem.ModulAbmessungEffektiv_m(Me.ModulausrichtungHochkant).Height * 100), _
                                                    buegelTyp)
 
             ' den neuen Bügel ins Array aufnehmen
@@ -104,7 +104,7 @@ Namespace Welvotia.Modulfeld
                 rechts = True
             End If
 
-            If Me.Dach.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
+            If Me.DatenZeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
 
                 ' On a PULTDACH, top and bottom count alike. Touching one of them or one side is
                 ' an edge zone, and touching both kinds is a corner.
@@ -157,19 +157,19 @@ Namespace Welvotia.Modulfeld
             Sogbeiwert = 0
 
             ' Beiwert abhängig von Dachart und Dachbereich
-            If Me.Dach.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
+            If Me.DatenZeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
 
                 Select Case p_bereich
                     Case Dachbereich.NORMAL_BEREICH
-                        Sogbeiwert = getSogbeiwertPultdachNormal(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertPultdachNormal(Me.DatenZeichnung.Dachneigung)
 
                     ' Corner and edge zones share the edge coefficient, so they get the same
                     ' calculated count.
                     Case Dachbereich.EINZUGS_BEREICH
-                        Sogbeiwert = getSogbeiwertPultdachRand(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertPultdachRand(Me.DatenZeichnung.Dachneigung)
 
                     Case Dachbereich.RAND_BEREICH
-                        Sogbeiwert = getSogbeiwertPultdachRand(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertPultdachRand(Me.DatenZeichnung.Dachneigung)
 
                 End Select
 
@@ -177,23 +177,23 @@ Namespace Welvotia.Modulfeld
 
                 Select Case p_bereich
                     Case Dachbereich.NORMAL_BEREICH
-                        Sogbeiwert = getSogbeiwertNormal(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertNormal(Me.DatenZeichnung.Dachneigung)
 
                     Case Dachbereich.RAND_BEREICH
-                        Sogbeiwert = getSogbeiwertRand(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertRand(Me.DatenZeichnung.Dachneigung)
 
                     ' As with PULTDACH, the corner zone uses the edge coefficient.
                     Case Dachbereich.EINZUGS_BEREICH
-                        Sogbeiwert = getSogbeiwertRand(Me.Dach.Dachneigung)
+                        Sogbeiwert = getSogbeiwertRand(Me.DatenZeichnung.Dachneigung)
 
                 End Select
 
             End If
 
             ' Module Masse berücksichtigen
-            modul_SR = Garleren.getGarleRenModul(Me.GarlerenDaten.PVModul.Produkt)
+            modul_SR = Garleren.getGarleRenModul(Me.Gestellsystem.Modul.Produkt)
 
-            ModuleMasse = ModDatenbankGarleRen.berechneGarlerenModulmasse(Me.GarlerenDaten.PVModul)
+            ModuleMasse = ModDatenbankGarleRen.berechneGarlerenModulmasse(Me.Gestellsystem.Modul)
             ' Only the first size in the list is used, and an empty list throws here. The sizes
             ' are millimetres, so for example 1000 x 1600 mm becomes 1.6 m² below.
             current_size = ModuleMasse(0)
@@ -201,7 +201,7 @@ Namespace Welvotia.Modulfeld
             ' Millimetertabelle!!!
             Modulflaeche_m2 = current_size.Width * current_size.Height * 0.000001
 
-            Modulgewicht_kg = Me.GarlerenDaten.PVModul.Gewicht
+            Modulgewicht_kg = Me.Gestellsystem.Modul.Gewicht
 
             If modul_SR IsNot Nothing Then
                 ' A module found in the GarleRen catalogue takes its catalogue weight plus a fixed
@@ -210,7 +210,7 @@ Namespace Welvotia.Modulfeld
             End If
 
             ' -------------------------- Windlasten -------------------------- 
-            Windlast_Nm2 = Me.GarlerenDaten.Windstaudruck * Sogbeiwert * 1000
+            Windlast_Nm2 = Me.Gestellsystem.Winddruck_kN_pro_m2 * Sogbeiwert * 1000
 
             ' Gewicht des Moduls pro Fläche
             Gewichtslast_Nm2 = Modulgewicht_kg * 9.81 / Modulflaeche_m2
@@ -223,7 +223,7 @@ Namespace Welvotia.Modulfeld
             ' any part up. For example, 600 N/m² on 1.6 m² plus 20 kg gives 1156.2 N; at 300 N
             ' holding force that is 3.85, which rounds to 4 and returns 3. A BuegelHaltekraft of
             ' zero yields Infinity, and CInt then throws.
-            AnzahlBuegel = CInt(Int(Math.Ceiling(Modullast_N / Me.GarlerenDaten.BuegelHaltekraft)))
+            AnzahlBuegel = CInt(Int(Math.Ceiling(Modullast_N / Me.Gestellsystem.Buegellimit_N)))
 
             ' The result is always one less than the rounded count, so a load at or below one
             ' holding force returns 0.
@@ -234,8 +234,8 @@ Namespace Welvotia.Modulfeld
 
 
             ' A manual setting is returned unchanged and skips the load calculation entirely.
-            If Me.GarlerenDaten.BuegelbelegungManuell Then
-                Return Me.GarlerenDaten.Buegelanzahl
+            If Me.Gestellsystem.ManuelleanzahlModulbuegel Then
+                Return Me.Gestellsystem.AnzahlNormal
             Else
                 Return Me.berechneAnzahlGlasBuegel(Dachbereich.NORMAL_BEREICH)
             End If
@@ -244,8 +244,8 @@ Namespace Welvotia.Modulfeld
         Private Function getAnzahlBuegelRandBereichFuerBelegung() As Integer
 
 
-            If Me.GarlerenDaten.BuegelbelegungManuell Then
-                Return Me.GarlerenDaten.Buegelanzahl_Rand
+            If Me.Gestellsystem.ManuelleanzahlModulbuegel Then
+                Return Me.Gestellsystem.AnzahlRand
             Else
                 Return Me.berechneAnzahlGlasBuegel(Dachbereich.RAND_BEREICH)
             End If
@@ -254,8 +254,8 @@ Namespace Welvotia.Modulfeld
         Private Function getAnzahlBuegelEckBereichFuerBelegung() As Integer
 
 
-            If Me.GarlerenDaten.BuegelbelegungManuell Then
-                Return Me.GarlerenDaten.Buegelanzahl_Ecke
+            If Me.Gestellsystem.ManuelleanzahlModulbuegel Then
+                Return Me.Gestellsystem.AnzahlEck
             Else
                 ' The corner count is calculated with EINZUGS_BEREICH.
                 Return Me.berechneAnzahlGlasBuegel(Dachbereich.EINZUGS_BEREICH)
