@@ -1,6 +1,5 @@
 #Region " hidden Imports "
 Imports Dachzeichnung = Galnelio.Dachzeichnung
-Imports Gestellsystem = PVscout.Gestellsystem
 Imports PVscout.Gestellsystem
 #End Region
 
