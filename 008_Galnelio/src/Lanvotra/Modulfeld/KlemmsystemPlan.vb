@@ -16,6 +16,10 @@ Namespace Lanvotra.Modulfeld
     Public Class KlemmsystemPlan : Inherits StatischesModulfeld
 
 
+        ' Artikelnummern der Befestigungsschienen, nach denen die Verlegung gewählt wird (Schlüssel mit eigenem Namen)
+        Private Const GESTELLSYSTEM_LANVOTRA_SCHIENE_VA37 As String = "GESTELLSYSTEM_LANVOTRA_SCHIENE_VA37"
+        Private Const GESTELLSYSTEM_LANVOTRA_SCHIENE_VA35 As String = "GESTELLSYSTEM_LANVOTRA_SCHIENE_VA35"
+
         Private m_AnzahlEndklemmen As Int32 = 0
         Private m_AnzahlMittelklemmen As Int32 = 0
         Private m_Schienen As List(Of Rail)

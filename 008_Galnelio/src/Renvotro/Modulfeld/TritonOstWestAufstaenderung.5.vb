@@ -11,16 +11,16 @@ Namespace Renvotro.Modulfeld
             Get
                 ' Slopes above 10° yield 0 for both orientations.
                 If Me.Gestellsystem.IstHochkant Then
-                    If Me.Dachdaten.Dachneigung <= 10 Then
+                    If Me.DatenZeichnung.Dachneigung <= 10 Then
                         Return 1
                     Else
                         Return 0
                     End If
                 Else
-                    If Me.Dachdaten.Dachneigung <= 10 Then
+                    If Me.DatenZeichnung.Dachneigung <= 10 Then
                         ' Landscape modules up to 10° slope are scaled by 1/cos(slope). For
                         ' example, 10° gives about 1.015.
-                        Return 1 / Math.Cos(Me.Dachdaten.Dachneigung / 180 * Math.PI)
+                        Return 1 / Math.Cos(Me.DatenZeichnung.Dachneigung / 180 * Math.PI)
                     Else
                         Return 0
                     End If
@@ -138,7 +138,7 @@ Namespace Renvotro.Modulfeld
         Private Function get_hph() As Double
             ' Parapet height over building height, with the building height converted from mm to m
             ' and the result capped at 0.1. For example, 0.5 m over 10000 mm gives 0.05.
-            Return Math.Min(Me.Dachdaten.Attikahoehe_m / (Me.Dachdaten.Gebaeudehoehe_mm / 1000), 0.1)
+            Return Math.Min(Me.DatenZeichnung.Attikahoehe_m / (Me.DatenZeichnung.Gebaeudehoehe / 1000), 0.1)
         End Function
 
 

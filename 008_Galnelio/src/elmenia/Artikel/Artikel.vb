@@ -5,6 +5,10 @@ Imports Galnelio.Typ
 Namespace elmenia.Artikel
     Public Class Artikel
         Inherits Galnelio.Artikel.Artikel
+
+        ' Artikelnummern der Befestigungsmittel mit durchgehenden Schienen (Schlüssel mit eigenem Namen)
+        Public Const ART_NUM_MARA_TR_fix_60_2950 As String = "ART_NUM_MARA_TR_fix_60_2950"
+        Public Const ART_NUM_MARA_TR_Fix_25_2550 As String = "ART_NUM_MARA_TR_Fix_25_2550"
         Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
             Try
                 'Der Artikel an sich besteht aus Eigenschaften und deren Werte
