@@ -66,7 +66,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusLinks = EnumStatusAbstaende.Kleiner1Meter
                 ElseIf Math.Abs(_AbstandLinks - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
                     _StatusLinks = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                ElseIf IstZwischen(100, 500, _AbstandLinks) Then
+                ElseIf liegtZwischen(100, 500, _AbstandLinks) Then
                     _StatusLinks = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                 ElseIf _AbstandLinks > 500 Then
                     _StatusLinks = EnumStatusAbstaende.Groesser5Meter
@@ -105,7 +105,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusRechts = EnumStatusAbstaende.Kleiner1Meter
                 ElseIf Math.Abs(_AbstandRechts - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
                     _StatusRechts = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                ElseIf IstZwischen(100, 500, _AbstandRechts) Then
+                ElseIf liegtZwischen(100, 500, _AbstandRechts) Then
                     _StatusRechts = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                 ElseIf _AbstandRechts > 500 Then
                     _StatusRechts = EnumStatusAbstaende.Groesser5Meter
@@ -141,7 +141,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusOben = EnumStatusAbstaende.Kleiner1Meter
                 ElseIf Math.Abs(_AbstandOben - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
                     _StatusOben = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                ElseIf IstZwischen(100, 500, _AbstandOben) Then
+                ElseIf liegtZwischen(100, 500, _AbstandOben) Then
                     _StatusOben = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                 ElseIf _AbstandOben > 500 Then
                     _StatusOben = EnumStatusAbstaende.Groesser5Meter
@@ -175,7 +175,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusUnten = EnumStatusAbstaende.Kleiner1Meter
                 ElseIf Math.Abs(_AbstandUnten - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                ElseIf IstZwischen(100, 500, _AbstandUnten) Then
+                ElseIf liegtZwischen(100, 500, _AbstandUnten) Then
                     _StatusUnten = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                 ElseIf _AbstandUnten > 500 Then
                     _StatusUnten = EnumStatusAbstaende.Groesser5Meter

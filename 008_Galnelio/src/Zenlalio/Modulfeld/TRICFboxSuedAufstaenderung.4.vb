@@ -35,7 +35,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                                          Order By Spalte).ToDictionary(Function(g) g.Spalte, Function(g) g.Group.ToList)
 
         For spaltenIndex As Integer = 0 To moduleNachSpalteNachZeile.Count - 1
-            Dim pvModuleZeile As List(Of PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(spaltenIndex)
+            Dim pvModuleZeile As List(Of Galnelio.Dachzeichnung.Controls.PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(spaltenIndex)
             For reihenIndex As Integer = 0 To pvModuleZeile.Count - 1
                 ' Modules of other types are skipped but still use up an index, so IndexSpalte and
                 ' AnzahlModuleWaagrecht count every module in the group.
@@ -58,7 +58,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         ' what earlier passes set on any module. The corner check, for example, reads
         ' RasterBereich of other modules.
         For spaltenIndex As Integer = 0 To moduleNachSpalteNachZeile.Count - 1
-            Dim pvModuleZeile As List(Of PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(spaltenIndex)
+            Dim pvModuleZeile As List(Of Galnelio.Dachzeichnung.Controls.PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(spaltenIndex)
             For reihenIndex As Integer = 0 To pvModuleZeile.Count - 1
                 If TypeOf pvModuleZeile(reihenIndex) Is Dachzeichnung.Controls.PVModulTRICF Then
                     Dim pvm As Dachzeichnung.Controls.PVModulTRICF = DirectCast(pvModuleZeile(reihenIndex), Dachzeichnung.Controls.PVModulTRICF)
@@ -73,7 +73,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Next
 
         For pvModuleMitSpaltenIndex As Integer = 0 To moduleNachSpalteNachZeile.Count - 1
-            Dim pvModuleZeile As List(Of PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(pvModuleMitSpaltenIndex)
+            Dim pvModuleZeile As List(Of Galnelio.Dachzeichnung.Controls.PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(pvModuleMitSpaltenIndex)
             For pvModulMitMitReihenIndexIndex As Integer = 0 To pvModuleZeile.Count - 1
                 If TypeOf pvModuleZeile(pvModulMitMitReihenIndexIndex) Is Dachzeichnung.Controls.PVModulTRICF Then
                     Dim pvm As Dachzeichnung.Controls.PVModulTRICF = DirectCast(pvModuleZeile(pvModulMitMitReihenIndexIndex), Dachzeichnung.Controls.PVModulTRICF)
@@ -88,7 +88,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Next
 
         For pvModuleMitSpaltenIndex As Integer = 0 To moduleNachSpalteNachZeile.Count - 1
-            Dim pvModuleZeile As List(Of PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(pvModuleMitSpaltenIndex)
+            Dim pvModuleZeile As List(Of Galnelio.Dachzeichnung.Controls.PVModul) = moduleNachSpalteNachZeile.Values.ElementAtOrDefault(pvModuleMitSpaltenIndex)
             For pvModulMitMitReihenIndexIndex As Integer = 0 To pvModuleZeile.Count - 1
                 If TypeOf pvModuleZeile(pvModulMitMitReihenIndexIndex) Is Dachzeichnung.Controls.PVModulTRICF Then
                     Dim pvm As Dachzeichnung.Controls.PVModulTRICF = DirectCast(pvModuleZeile(pvModulMitMitReihenIndexIndex), Dachzeichnung.Controls.PVModulTRICF)
@@ -111,7 +111,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
     ''' </summary>
     Private Function PruefeUndSetzeEckBereich(ByVal p_pvm As Dachzeichnung.Controls.PVModulTRICF, _
                                               ByVal p_Modulfeldaten As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten) As Boolean
-        Dim Reihe As List(Of PVModul)
+        Dim Reihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
         Dim Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
         Dim pvModulVergleich As Dachzeichnung.Controls.PVModulTRICF
         Dim gefundeneSpalten As List(Of Integer)

@@ -12,9 +12,9 @@ Namespace Zenlalio.Modulfeld
         ''' spacing is cut into pieces of that spacing, each followed by a gap of the joint width,
         ''' plus a remainder piece.
         ''' </summary>
-        Private Function SchieneNachDehungsfugeBauen(p_Referenzkante As Double, p_strecken As List(Of Strecke), p_Dehnungsfuge As Dehnungsfuge, p_Schienenbreite_m As Decimal, p_Skalierungsfaktor As Single, p_RoofElemente As RoofElemente, p_schienenrichtung_quer As Boolean, p_ArtDerSchiene As enumArtDerSchiene) As List(Of Rail)
+        Private Function SchieneNachDehungsfugeBauen(p_Referenzkante As Double, p_strecken As List(Of Strecke), p_Dehnungsfuge As Dehnungsfuge, p_Schienenbreite_m As Decimal, p_Skalierungsfaktor As Single, p_RoofElemente As RoofElemente, p_schienenrichtung_quer As Boolean, p_ArtDerSchiene As enumArtDerSchiene) As List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
-            Dim res As New List(Of Rail)
+            Dim res As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
 
             If (p_schienenrichtung_quer) Then
 
@@ -45,7 +45,7 @@ Namespace Zenlalio.Modulfeld
                             p_pointOfPvReihe = New PointF(CType((phStrecke.Start + CDbl((p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm) * i)) / 10, Single), CType(p_Referenzkante / 10, Single))
                             p_sizeOfPvReihe = New SizeF(CType(p_Dehnungsfuge.XAbstandBeginnNach_mm / 10, Single), CType((p_Schienenbreite_m * 100), Single))
 
-                            Dim Schine As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
+                            Dim Schine As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
                             Schine.Selected = True
                             res.Add(Schine)
 
@@ -57,7 +57,7 @@ Namespace Zenlalio.Modulfeld
                         p_pointOfPvReihe = New PointF(CType((phStrecke.Start + CDbl((p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm) * anzahlFelderLinkeDuoReihe)) / 10, Single), CType(p_Referenzkante / 10, Single))
                         p_sizeOfPvReihe = New SizeF(CType(AbstandLaengsuebrig / 10, Single), CType((p_Schienenbreite_m * 100), Single))
 
-                        Dim SchineRechts As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
+                        Dim SchineRechts As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
                         SchineRechts.Selected = True
                         res.Add(SchineRechts)
                     Else
@@ -68,7 +68,7 @@ Namespace Zenlalio.Modulfeld
                         p_pointOfPvReihe = New PointF(CType(phStrecke.Start / 10, Single), CType(p_Referenzkante / 10, Single))
                         p_sizeOfPvReihe = New SizeF(CType(phStrecke.Laenge / 10, Single), CType((p_Schienenbreite_m * 100), Single))
 
-                        Dim Schine As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
+                        Dim Schine As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
 
                         Schine.Selected = True
                         res.Add(Schine)
@@ -101,7 +101,7 @@ Namespace Zenlalio.Modulfeld
                             p_pointOfPvReihe = New PointF(CType(p_Referenzkante / 10, Single), CType((phStrecke.Start + CDbl((p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * i)) / 10, Single))
                             p_sizeOfPvReihe = New SizeF(CType((p_Schienenbreite_m * 100), Single), CType(p_Dehnungsfuge.YAbstandBeginnNach_mm / 10, Single))
 
-                            Dim Schine As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
+                            Dim Schine As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
                             Schine.Selected = True
                             res.Add(Schine)
                             AbstandLaengsuebrig -= CDbl(p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)
@@ -111,7 +111,7 @@ Namespace Zenlalio.Modulfeld
                         p_pointOfPvReihe = New PointF(CType(p_Referenzkante / 10, Single), CType((phStrecke.Start + CDbl((p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * anzahlFelderLinkeDuoReihe)) / 10, Single))
                         p_sizeOfPvReihe = New SizeF(CType((p_Schienenbreite_m * 100), Single), CType(AbstandLaengsuebrig / 10, Single))
 
-                        Dim Schine2 As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
+                        Dim Schine2 As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), p_ArtDerSchiene)
                         Schine2.Selected = True
                         res.Add(Schine2)
                     Else
@@ -122,7 +122,7 @@ Namespace Zenlalio.Modulfeld
                         p_pointOfPvReihe = New PointF(CType(p_Referenzkante / 10, Single), CType(phStrecke.Start / 10, Single))
                         p_sizeOfPvReihe = New SizeF(CType((p_Schienenbreite_m * 100), Single), CType(phStrecke.Laenge / 10, Single))
 
-                        Dim Schine3 As New Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), enumArtDerSchiene.LangsSchiene)
+                        Dim Schine3 As New Galnelio.Dachzeichnung.Controls.Rail(p_pointOfPvReihe, p_Skalierungsfaktor, p_RoofElemente, p_sizeOfPvReihe, New List(Of Integer), enumArtDerSchiene.LangsSchiene)
                         Schine3.Selected = True
                         res.Add(Schine3)
 

@@ -68,7 +68,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 								ZurueckgesetzteEcken)
 						End If
 
-						If IstZwischen(2, DreireihigeEinheitenGruppen.Count - 3, i) Then
+						If liegtZwischen(2, DreireihigeEinheitenGruppen.Count - 3, i) Then
 							Me.StatusAbstandSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
 						End If
 
@@ -87,8 +87,8 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 
 				Dim Stoererblock As Boolean = False
 
-				If (IstZwischen(1, Math.Min(5, EinheitenSpalte.Count - 2), j) AndAlso DreireihigeEinheit.StatusAbstandOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter) OrElse _
-					(IstZwischen(Math.Min(EinheitenSpalte.Count - 6, EinheitenSpalte.Count - 2), EinheitenSpalte.Count - 2, j) AndAlso DreireihigeEinheit.StatusAbstandUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter) Then
+				If (liegtZwischen(1, Math.Min(5, EinheitenSpalte.Count - 2), j) AndAlso DreireihigeEinheit.StatusAbstandOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter) OrElse _
+					(liegtZwischen(Math.Min(EinheitenSpalte.Count - 6, EinheitenSpalte.Count - 2), EinheitenSpalte.Count - 2, j) AndAlso DreireihigeEinheit.StatusAbstandUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter) Then
 					' A column needs at least seven units to count as an obstruction block. With
 					' 10 units the bounds are 1 to 5 at the top and 4 to 8 at the bottom.
 					If EinheitenSpalte.Count - 2 > 0 AndAlso EinheitenSpalte.Count - 6 > 0 Then

@@ -60,7 +60,7 @@ Namespace Zenlalio.Modulfeld
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(abstandLinks - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.ModulBreite)) <= 1 Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, abstandLinks) Then
+                    ElseIf liegtZwischen(100, 500, abstandLinks) Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf abstandLinks > 500 Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
@@ -104,7 +104,7 @@ Namespace Zenlalio.Modulfeld
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(abstandRechts - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.ModulBreite)) <= 1 Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, abstandRechts) Then
+                    ElseIf liegtZwischen(100, 500, abstandRechts) Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf abstandRechts > 500 Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
@@ -145,7 +145,7 @@ Namespace Zenlalio.Modulfeld
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(abstandOben - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.ModulHöhe)) <= 5 Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, abstandOben) Then
+                    ElseIf liegtZwischen(100, 500, abstandOben) Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf abstandOben > 500 Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
@@ -189,7 +189,7 @@ Namespace Zenlalio.Modulfeld
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(abstandUnten - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.ModulHöhe)) <= 5 Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, abstandUnten) Then
+                    ElseIf liegtZwischen(100, 500, abstandUnten) Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf abstandUnten > 500 Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter

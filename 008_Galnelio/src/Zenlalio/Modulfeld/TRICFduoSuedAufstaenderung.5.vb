@@ -42,7 +42,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
@@ -82,7 +82,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
@@ -119,7 +119,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
@@ -156,7 +156,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter

@@ -145,7 +145,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
     Private Sub kragArmPruefen()
         Dim innen As Boolean
         Dim schienen As New List(Of Rail)
-        Dim Pvliste As List(Of PVModul)
+        Dim Pvliste As List(Of Galnelio.Dachzeichnung.Controls.PVModul)
 
         schienen.AddRange(GrundSchienen)
         schienen.AddRange(EinlegeSchienen)
