@@ -161,8 +161,8 @@ Partial Public Class EinlegesystemZweilagig
             breiteModul_m = CDbl(Me.ModulTyp.Abmessungen.Laenge_mm / 1000)
         End If
 
-        schneelast = CDbl(Me.GrundlagenDatenModul.Schneelast_kN_m2)
-        windlast = CDbl(Me.GrundlagenDatenModul.Windlast_kN_m2)
+        schneelast = CDbl(Me.Gestellsystem.SchneelastAmBoden_kN_pro_m2)
+        windlast = CDbl(Me.Gestellsystem.Winddruck_kN_pro_m2)
 
         ' Used when no statics object exists, and also the lower bound below.
         hakenProQm = 0.5
