@@ -18,6 +18,14 @@ Partial Public Class ReJectBaSuedAufstaenderung
 #Region "Member"
     Private m_Schienen As List(Of Rail)
     Private m_luecken As List(Of RectangleF)
+
+    ''' <summary>
+    ''' Legt die Listen der Schienen und Lücken für ein neues Modulfeld leer an.
+    ''' </summary>
+    Private Sub Init()
+        m_Schienen = New List(Of Rail)
+        m_luecken = New List(Of RectangleF)
+    End Sub
 #End Region
 
 #Region "Eigenschaften"

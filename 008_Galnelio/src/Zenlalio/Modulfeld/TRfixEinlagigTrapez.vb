@@ -32,7 +32,7 @@ Public Class TRfixEinlagigTrapez
         End If
         Dim MaximalAuftretendeWindlast_kN As Decimal = Gestellsystem.Winddruck_kN_pro_m2
         Dim MaximalAuftretendeSchneelast_kN As Decimal = Gestellsystem.SchneelastAmBoden_kN_pro_m2
-        Return CDbl(Me.Gestellsystem.Befestigungsmittel.Item(DatenZeichnung.Materialart).getTabellenwert(Dachneigung, Modulhoehe_m, MaximalAuftretendeWindlast_kN, MaximalAuftretendeSchneelast_kN))
+        Return CDbl(Me.Gestellsystem.Befestigungsmittel(DatenZeichnung.Materialart).getTabellenwert(Dachneigung, Modulhoehe_m, MaximalAuftretendeWindlast_kN, MaximalAuftretendeSchneelast_kN))
 
 
     End Function
