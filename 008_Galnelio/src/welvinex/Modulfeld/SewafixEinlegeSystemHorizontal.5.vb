@@ -210,7 +210,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
     Shared Function GrundschieneParallelDachkonstruktion(ByVal DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_ModuleHochkantMontiert As Boolean) As Boolean
 
         'Flachdach                
-        If DatenZeichnung.istFlachdach Then
+        If DatenZeichnung.istFlachDach(DatenZeichnung.Dachart) Then
             If DatenZeichnung.DachAusrichtungModul.istHorizontal Then
                 Return True
             End If
