@@ -87,7 +87,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
     End Function
     Private Sub setzeBodenschienen()
         ' Half the module width is passed as the horizontal spacing.
-        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor, Modulfeldbreite_m)
+        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.getModulBreite_m(Me.ModulausrichtungHochkant) / 2, RoofElemente, Me.Skalierungsfaktor, Me.MaximaleBreite_m)
     End Sub
     Public Sub setzeBodenschienen(ByRef Schienen As List(Of Controls.Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of Controls.ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single, ByVal Modulfeldbreite_m As Double)
         '########## überlagern bzw. überschreiben
@@ -260,7 +260,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Return t_ret
     End Function
     Private Sub setzeModulTraeger()
-        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor)
+        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.getModulBreite_m(Me.ModulausrichtungHochkant) / 2, RoofElemente, Me.Skalierungsfaktor)
     End Sub
 End Class
 End Namespace
