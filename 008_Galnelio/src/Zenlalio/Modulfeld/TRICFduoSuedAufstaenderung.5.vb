@@ -51,18 +51,18 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     ' With several neighbours the highest enum value wins, so the declaration
                     ' order of EnumStatusAbstaende sets the priority. The equal branch changes
                     ' nothing.
-                    If p_AusgangsModul.StatusAbstaendeLinks = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeLinks Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandLinks = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandLinks Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul Links davon -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeLinks = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatRechtenNachbarn Then
@@ -88,18 +88,18 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeRechts = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeRechts Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandRechts = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandRechts Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist rechts davon -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeRechts = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatOberenNachbarn Then
@@ -125,18 +125,18 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeOben = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeOben = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeOben Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandOben = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandOben Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist oberhalb -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeOben = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatUnterenNachbarn Then
@@ -162,18 +162,18 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeUnten = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeUnten Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandUnten = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandUnten = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandUnten Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist unterhalb -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeUnten = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter
         End If
 
     End Sub
