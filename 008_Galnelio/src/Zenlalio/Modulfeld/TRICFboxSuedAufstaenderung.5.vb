@@ -44,10 +44,10 @@ Namespace Zenlalio.Modulfeld
 				Else
 
 					'Module oberhalb, der nächste zuerst
-					Dim pvModuleOben = (From m In PvModule Where m.UntereKante <= p_pvm.ObereKante AndAlso m.LinkeKante = p_pvm.LinkeKante Order By m.UntereKante Descending).ToList
+					Dim pvModuleOben = (From m In PvModule Where m.Bottom_cm <= p_pvm.Top_cm AndAlso m.Left_cm = p_pvm.Left_cm Order By m.Bottom_cm Descending).ToList
 
 					'Module unterhalb, der nächste zuerst
-					Dim pvModuleUnten = (From m In PvModule Where m.ObereKante >= p_pvm.UntereKante AndAlso m.LinkeKante = p_pvm.LinkeKante Order By m.ObereKante).ToList
+					Dim pvModuleUnten = (From m In PvModule Where m.Top_cm >= p_pvm.Bottom_cm AndAlso m.Left_cm = p_pvm.Left_cm Order By m.Top_cm).ToList
 
 					If pvModuleOben.Count = 0 Then
 
@@ -105,8 +105,8 @@ Namespace Zenlalio.Modulfeld
 			ElseIf p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand Then
 				laufmodul_ist_rand = False
 
-			ElseIf (From m In PvModuleTRICF Where m.Bereich = BasisGestellZenlalio.Bereich.Rand AndAlso m.UntereKante = p_pvm.ObereKante AndAlso m.LinkeKante = p_pvm.LinkeKante).Count > 0 AndAlso
-				   (From m In PvModuleTRICF Where m.Bereich = BasisGestellZenlalio.Bereich.Rand AndAlso m.ObereKante = p_pvm.UntereKante AndAlso m.LinkeKante = p_pvm.LinkeKante).Count > 0 Then
+			ElseIf (From m In PvModuleTRICF Where m.Bereich = BasisGestellZenlalio.Bereich.Rand AndAlso m.Bottom_cm = p_pvm.Top_cm AndAlso m.Left_cm = p_pvm.Left_cm).Count > 0 AndAlso
+				   (From m In PvModuleTRICF Where m.Bereich = BasisGestellZenlalio.Bereich.Rand AndAlso m.Top_cm = p_pvm.Bottom_cm AndAlso m.Left_cm = p_pvm.Left_cm).Count > 0 Then
 
 				'Modul liegt zwischen zwei Randmodulen
 				p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
@@ -132,19 +132,19 @@ Namespace Zenlalio.Modulfeld
 
 				' Left edges within this distance count as aligned. For example, Toleranz 0.01
 				' gives a window of ±2.
-				Dim MogelAbstand As Double = Gestellsystem.Toleranz * 100 + 1
+				Dim MogelAbstand As Double = Gestellsystem.Toleranz_m * 100 + 1
 
 				If p_AusgangsPvModul.HatModulDarueber Then
 
 					' ToDictionary throws if two modules in this row share a LinkeKante.
 					Dim PvModuleOben = (From p In PvModule
-										Where p.UntereKante = p_AusgangsPvModul.ObereKante
-										Order By p.LinkeKante
-										Select p).ToDictionary(Function(k) k.LinkeKante, Function(d) d)
+										Where p.Bottom_cm = p_AusgangsPvModul.Top_cm
+										Order By p.Left_cm
+										Select p).ToDictionary(Function(k) k.Left_cm, Function(d) d)
 					PvModuleNachKante = PvModuleOben
 
-					Dim untereGrenze As Double = p_AusgangsPvModul.LinkeKante - MogelAbstand
-					Dim obereGrenze As Double = p_AusgangsPvModul.LinkeKante + MogelAbstand
+					Dim untereGrenze As Double = p_AusgangsPvModul.Left_cm - MogelAbstand
+					Dim obereGrenze As Double = p_AusgangsPvModul.Left_cm + MogelAbstand
 
 					Dim nachbarKanten = (From kante In PvModuleNachKante.Keys Where kante >= untereGrenze AndAlso kante <= obereGrenze Select kante).ToList()
 
@@ -166,13 +166,13 @@ Namespace Zenlalio.Modulfeld
 				If p_AusgangsPvModul.HatModulDarunter Then
 
 					Dim PvModuleUnten = (From p In PvModule
-										 Where p.ObereKante = p_AusgangsPvModul.UntereKante
-										 Order By p.LinkeKante
-										 Select p).ToDictionary(Function(k) k.LinkeKante, Function(d) d)
+										 Where p.Top_cm = p_AusgangsPvModul.Bottom_cm
+										 Order By p.Left_cm
+										 Select p).ToDictionary(Function(k) k.Left_cm, Function(d) d)
 					PvModuleNachKante = PvModuleUnten
 
-					Dim untereGrenze As Double = p_AusgangsPvModul.LinkeKante - MogelAbstand
-					Dim obereGrenze As Double = p_AusgangsPvModul.LinkeKante + MogelAbstand
+					Dim untereGrenze As Double = p_AusgangsPvModul.Left_cm - MogelAbstand
+					Dim obereGrenze As Double = p_AusgangsPvModul.Left_cm + MogelAbstand
 
 					Dim nachbarKanten = (From kante In PvModuleNachKante.Keys Where kante >= untereGrenze AndAlso kante <= obereGrenze Select kante).ToList()
 

@@ -32,7 +32,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     ' Math.Round rounds halves to even, so 2.5 becomes 2 and 3.5 becomes 4.
                     ' Overlapping modules give a negative gap, which ends up as Kleiner1Meter
                     ' unless it lies within 1 cm of the configured gap.
-                    Dim Abstand As Double = Math.Round(p_AusgangsModul.LinkeKante_cm - NachbarLinks.RechteKante_cm)
+                    Dim Abstand As Double = Math.Round(p_AusgangsModul.Left_cm - NachbarLinks.Right_cm)
                     ' The order of these tests matters. The exact-gap test must come before the
                     ' under-1-m test, or a normal gap below 100 would be reported as
                     ' Kleiner1Meter.
@@ -75,7 +75,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' Same rules as the left side, with the gap taken from this module's right
                     ' edge to the neighbour's left edge.
-                    Dim Abstand As Double = Math.Round(NachbarRechts.LinkeKante_cm - p_AusgangsModul.RechteKante_cm)
+                    Dim Abstand As Double = Math.Round(NachbarRechts.Left_cm - p_AusgangsModul.Right_cm)
                     If Math.Abs(Abstand - p_AbsandHorizontal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
@@ -112,7 +112,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' The vertical sides use the vertical gap and Laenge where the horizontal
                     ' sides use Breite.
-                    Dim Abstand As Double = Math.Round(p_AusgangsModul.ObereKante_cm - NachbarOben.UntereKante_cm)
+                    Dim Abstand As Double = Math.Round(p_AusgangsModul.Top_cm - NachbarOben.Bottom_cm)
                     If Math.Abs(Abstand - p_AbstandVertikal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
@@ -149,7 +149,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' Same rules as the top side, with the gap taken from this module's bottom
                     ' edge to the neighbour's top edge.
-                    Dim Abstand As Double = Math.Round(NachbarUnten.ObereKante_cm - p_AusgangsModul.UntereKante_cm)
+                    Dim Abstand As Double = Math.Round(NachbarUnten.Top_cm - p_AusgangsModul.Bottom_cm)
                     If Math.Abs(Abstand - p_AbstandVertikal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m

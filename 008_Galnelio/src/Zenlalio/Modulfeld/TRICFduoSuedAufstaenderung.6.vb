@@ -106,8 +106,8 @@ Namespace Zenlalio.Modulfeld
                     ' Within a row the column index follows the order in PvModule, because rows
                     ' are sorted only by top edge. Both indices start at 1.
                     md.IndexSpalte = o + 1
-                    md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.LinkeKanteModul_cm).Min
-                    md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.RechteKanteModul_cm).Max
+                    md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Left_cm).Min
+                    md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Right_cm).Max
                     md.ModulfeldObereKante_cm = pvmTF.OberkanteModul_cm
                     md.ModulfeldUntereKante_cm = pvmTF.UnterkanteModul_cm
                     ' sizeInMM is in millimetres; for example, 1000 mm gives 100 cm.
@@ -152,9 +152,9 @@ Namespace Zenlalio.Modulfeld
                 ' Columns 1 to 4 count on the left and N-3 to N on the right. The module edge must
                 ' also lie within 1.1 times the corner width from the field edge.
                 If liegtZwischen(1, anzahlEckmodule, md.IndexSpalte) AndAlso p_linksHinzufuegen Then
-                    Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + eckbreite * 1.1, pvmTF.LinkeKanteModul_cm)
+                    Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + eckbreite * 1.1, pvmTF.Left_cm)
                 ElseIf liegtZwischen(md.AnzahlModuleWaagrecht - (anzahlEckmodule - 1), md.AnzahlModuleWaagrecht, md.IndexSpalte) AndAlso p_rechtsHinzufuegen Then
-                    Return liegtZwischen(md.ModulfeldRechteKante_cm - eckbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.RechteKanteModul_cm)
+                    Return liegtZwischen(md.ModulfeldRechteKante_cm - eckbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.Right_cm)
                 End If
             End If
 
@@ -221,12 +221,12 @@ Namespace Zenlalio.Modulfeld
                 If faktorRandbreite <= 0 Then
                     Return True
                 End If
-                Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + randbreite * 1.1, pvmTF.LinkeKanteModul_cm)
+                Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + randbreite * 1.1, pvmTF.Left_cm)
             ElseIf liegtZwischen(md.AnzahlModuleWaagrecht - (anzahlRandmodule - 1), md.AnzahlModuleWaagrecht, md.IndexSpalte) AndAlso p_rechtsHinzufuegen Then
                 If faktorRandbreite <= 0 Then
                     Return True
                 End If
-                Return liegtZwischen(md.ModulfeldRechteKante_cm - randbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.RechteKanteModul_cm)
+                Return liegtZwischen(md.ModulfeldRechteKante_cm - randbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.Right_cm)
             End If
 
             Return False
