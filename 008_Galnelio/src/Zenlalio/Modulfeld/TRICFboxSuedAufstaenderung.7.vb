@@ -16,7 +16,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         ' With no neighbour on a side, that side counts as a free edge, the same as a gap over 5
         ' m.
         If Not p_AusgangsModul.HatLinkeNachbarn Then
-            p_AusgangsModul.AbstandLinks = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandLinks = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
             Dim l_LinkeNachbarn As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
@@ -55,17 +55,17 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 ' Among several neighbours, the status with the larger enum value wins. So the
                 ' result depends on the declaration order of EnumStatusAbstaende. A value left
                 ' over from an earlier run is only replaced by a larger one.
-                If p_AusgangsModul.AbstandLinks = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.AbstandLinks = l_AbstandStatus Then
-                    p_AusgangsModul.AbstandLinks = l_AbstandStatus
-                ElseIf l_AbstandStatus > p_AusgangsModul.AbstandLinks Then
-                    p_AusgangsModul.AbstandLinks = l_AbstandStatus
+                If p_AusgangsModul.StatusAbstandLinks = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.StatusAbstandLinks = l_AbstandStatus Then
+                    p_AusgangsModul.StatusAbstandLinks = l_AbstandStatus
+                ElseIf l_AbstandStatus > p_AusgangsModul.StatusAbstandLinks Then
+                    p_AusgangsModul.StatusAbstandLinks = l_AbstandStatus
                 End If
             Next
 
         End If
 
         If Not p_AusgangsModul.HatRechteNachbarn Then
-            p_AusgangsModul.AbstandRechts = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandRechts = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
             Dim RechteNachbarn As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
@@ -96,17 +96,17 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
                 End If
 
-                If p_AusgangsModul.AbstandRechts = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.AbstandRechts = l_AbstandStatus Then
-                    p_AusgangsModul.AbstandRechts = l_AbstandStatus
-                ElseIf l_AbstandStatus > p_AusgangsModul.AbstandRechts Then
-                    p_AusgangsModul.AbstandRechts = l_AbstandStatus
+                If p_AusgangsModul.StatusAbstandRechts = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.StatusAbstandRechts = l_AbstandStatus Then
+                    p_AusgangsModul.StatusAbstandRechts = l_AbstandStatus
+                ElseIf l_AbstandStatus > p_AusgangsModul.StatusAbstandRechts Then
+                    p_AusgangsModul.StatusAbstandRechts = l_AbstandStatus
                 End If
             Next
 
         End If
 
         If Not p_AusgangsModul.HatObereNachbarn Then
-            p_AusgangsModul.AbstandOben = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandOben = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
             Dim l_ObereNachbarn As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
@@ -137,16 +137,16 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
                 End If
 
-                If p_AusgangsModul.AbstandOben = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.AbstandOben = l_AbstandStatus Then
-                    p_AusgangsModul.AbstandOben = l_AbstandStatus
-                ElseIf l_AbstandStatus > p_AusgangsModul.AbstandOben Then
-                    p_AusgangsModul.AbstandOben = l_AbstandStatus
+                If p_AusgangsModul.StatusAbstandOben = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.StatusAbstandOben = l_AbstandStatus Then
+                    p_AusgangsModul.StatusAbstandOben = l_AbstandStatus
+                ElseIf l_AbstandStatus > p_AusgangsModul.StatusAbstandOben Then
+                    p_AusgangsModul.StatusAbstandOben = l_AbstandStatus
                 End If
             Next
         End If
 
         If Not p_AusgangsModul.HatUntereNachbarn Then
-            p_AusgangsModul.AbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
             Dim l_UntereNachbarn As New List(Of Galnelio.Dachzeichnung.Controls.PVModul)
@@ -175,10 +175,10 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
                 End If
 
-                If p_AusgangsModul.AbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.AbstandUnten = l_AbstandStatus Then
-                    p_AusgangsModul.AbstandUnten = l_AbstandStatus
-                ElseIf l_AbstandStatus > p_AusgangsModul.AbstandUnten Then
-                    p_AusgangsModul.AbstandUnten = l_AbstandStatus
+                If p_AusgangsModul.StatusAbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt OrElse p_AusgangsModul.StatusAbstandUnten = l_AbstandStatus Then
+                    p_AusgangsModul.StatusAbstandUnten = l_AbstandStatus
+                ElseIf l_AbstandStatus > p_AusgangsModul.StatusAbstandUnten Then
+                    p_AusgangsModul.StatusAbstandUnten = l_AbstandStatus
                 End If
             Next
         End If
