@@ -25,7 +25,7 @@ Namespace Zenlalio.Modulfeld
                                             ) As KeyValuePair(Of Integer, Tuple(Of Boolean, Boolean))
 
             'Module vom Rand aufsteigend sortieren (Niedrigste Modulkante Y zuerst) und in eine Liste mappen
-            Dim gruppen = PvModule.Where(Function(pim) pim.OberkanteModul_cm >= p_ObereBegrenzung_cm).OrderBy(Function(pim) pim.OberkanteModul_cm).GroupBy(Function(pim) pim.OberkanteModul_cm, Function(oberkante, pims) New With {oberkante, pims}).OrderBy(
+            Dim gruppen = PvModule.Where(Function(pim) pim.Top_cm >= p_ObereBegrenzung_cm).OrderBy(Function(pim) pim.Top_cm).GroupBy(Function(pim) pim.Top_cm, Function(oberkante, pims) New With {oberkante, pims}).OrderBy(
                 Function(gr)
                     ' A row is the set of modules with exactly the same top edge. Rows start at
                     ' p_ObereBegrenzung_cm and go by ascending top edge.
@@ -76,9 +76,9 @@ Namespace Zenlalio.Modulfeld
 
             'Module des gesonderten Bereichs zeilenweise gruppieren
             Dim gruppen = PvModule.Where(Function(pim) TypeOf pim Is PVModulTRICF AndAlso DirectCast(pim, PVModulTRICF).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung).OrderBy(
-                                                       Function(pim) pim.OberkanteModul_cm
+                                                       Function(pim) pim.Top_cm
                                                    ).GroupBy(
-                                                       Function(pim) pim.OberkanteModul_cm, Function(oberkante, pims) New With {oberkante, pims}
+                                                       Function(pim) pim.Top_cm, Function(oberkante, pims) New With {oberkante, pims}
                                                    ).OrderBy(
                                                        Function(gr)
                                                            Return gr.oberkante
@@ -108,7 +108,7 @@ Namespace Zenlalio.Modulfeld
                     md.IndexSpalte = o + 1
                     md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Left_cm).Min
                     md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Right_cm).Max
-                    md.ModulfeldObereKante_cm = pvmTF.OberkanteModul_cm
+                    md.ModulfeldObereKante_cm = pvmTF.Top_cm
                     md.ModulfeldUntereKante_cm = pvmTF.UnterkanteModul_cm
                     ' sizeInMM is in millimetres; for example, 1000 mm gives 100 cm.
                     md.Modulbreite_cm = CSng(pvmTF.sizeInMM.Width / 10)
