@@ -49,29 +49,29 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
             Dim linkeKante As Double = 0
             Dim rechteKante As Double = 0
-            linkeKante = PvSpalte.x_mm
-            rechteKante = PvSpalte.x_ende_mm - Randabstand * 2.0
+            linkeKante = PvSpalte.X_Links_mm
+            rechteKante = PvSpalte.X_Rechts_mm - Randabstand * 2.0
 
             If Not SchienenDictionary.ContainsKey(linkeKante) Then SchienenDictionary.Add(linkeKante, New List(Of Strecke))
             If Not SchienenDictionary.ContainsKey(rechteKante) Then SchienenDictionary.Add(rechteKante, New List(Of Strecke))
 
 
             ' Each column adds two segments split at mid-height.
-            SchienenDictionary(linkeKante).Add(New Strecke(PvSpalte.y_mm, PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5))
-            SchienenDictionary(linkeKante).Add(New Strecke(PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5, PvSpalte.y_endeSpalte_mm))
+            SchienenDictionary(linkeKante).Add(New Strecke(PvSpalte.Y_Oben_mm, PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5))
+            SchienenDictionary(linkeKante).Add(New Strecke(PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5, PvSpalte.Y_Unten_mm))
 
-            SchienenDictionary(rechteKante).Add(New Strecke(PvSpalte.y_mm, PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5))
-            SchienenDictionary(rechteKante).Add(New Strecke(PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5, PvSpalte.y_endeSpalte_mm))
+            SchienenDictionary(rechteKante).Add(New Strecke(PvSpalte.Y_Oben_mm, PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5))
+            SchienenDictionary(rechteKante).Add(New Strecke(PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5, PvSpalte.Y_Unten_mm))
 
 
             ' Only inner positions strictly inside this column's x-range get rails here.
-            For Each y_1 In From simSchienenY In BoltLocations Where PvSpalte.x_mm < simSchienenY AndAlso simSchienenY < PvSpalte.x_ende_mm Select simSchienenY
+            For Each y_1 In From simSchienenY In BoltLocations Where PvSpalte.X_Links_mm < simSchienenY AndAlso simSchienenY < PvSpalte.X_Rechts_mm Select simSchienenY
                 If y_1 > 0 Then
                     If Not SchienenDictionary.ContainsKey(y_1) Then
                         SchienenDictionary.Add(y_1, New List(Of Strecke))
                     End If
-                    SchienenDictionary(y_1).Add(New Strecke(PvSpalte.y_mm, PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5))
-                    SchienenDictionary(y_1).Add(New Strecke(PvSpalte.y_mm + PvSpalte.Spaltenhoehe_mm * 0.5, PvSpalte.y_endeSpalte_mm))
+                    SchienenDictionary(y_1).Add(New Strecke(PvSpalte.Y_Oben_mm, PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5))
+                    SchienenDictionary(y_1).Add(New Strecke(PvSpalte.Y_Oben_mm + PvSpalte.Laenge_mm * 0.5, PvSpalte.Y_Unten_mm))
                 End If
             Next
 
