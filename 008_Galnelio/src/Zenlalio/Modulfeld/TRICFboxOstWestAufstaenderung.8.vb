@@ -24,10 +24,10 @@ Namespace Zenlalio.Modulfeld
             ' width unchanged. Rows are grouped by exactly equal Single Y, so units whose Y
             ' differs by any amount land in separate rows.
             Dim PVGeneratorEinheitenMtx As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) = (From ge In PVGeneratorEinheiten
-                                                                                                                                     Where Not (ge.Position.Y > p_ObereBegrenzung_cm) AndAlso ge.Position.Y + (ge.Höhe / 10) >= p_UntereBegrenzung_cm
-                                                                                                                                     Where Not (ge.Position.X > p_RechteBegrenzung_cm) AndAlso ge.Position.X + ge.Breite >= p_LinkeBegrenzung_cm
-                                                                                                                                     Order By ge.Position.Y
-                                                                                                                                     Group By Key = ge.Position.Y Into Fg = Group
+                                                                                                                                     Where Not (ge.Top_cm > p_ObereBegrenzung_cm) AndAlso ge.Top_cm + (ge.Höhe / 10) >= p_UntereBegrenzung_cm
+                                                                                                                                     Where Not (ge.Left_cm > p_RechteBegrenzung_cm) AndAlso ge.Left_cm + ge.Breite >= p_LinkeBegrenzung_cm
+                                                                                                                                     Order By ge.Top_cm
+                                                                                                                                     Group By Key = ge.Top_cm Into Fg = Group
                                                                                                                                      Order By Key
                                                                                                                                     ).ToDictionary(Function(e) e.Key, Function(e) e.Fg.ToList)
 
@@ -64,8 +64,8 @@ Namespace Zenlalio.Modulfeld
             ' from 1 by ascending Y.
             PVgruppeMtx = (From ge In Me.PVGeneratorEinheiten
                            Where TypeOf ge Is PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl AndAlso DirectCast(ge, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung
-                           Order By ge.Position.Y
-                           Group By Y = ge.Position.Y
+                           Order By ge.Top_cm
+                           Group By Y = ge.Top_cm
                            Into FG = Group
                            Order By Y
                           ) _
