@@ -140,6 +140,22 @@ Partial Class Dachkonstruktion
         End Get
     End Property
 
+    ''' <summary>
+    ''' Linker und rechter Rand der Dachkonstruktion in Zehntelmillimetern (left_cm/right_cm mal 100),
+    ''' wie die Lattungsrechnung sie liest: Links / 10 ergibt den Rand in mm.
+    ''' </summary>
+    Public ReadOnly Property Links As Decimal
+        Get
+            Return Me.left_cm * 100
+        End Get
+    End Property
+
+    Public ReadOnly Property Rechts As Decimal
+        Get
+            Return Me.right_cm * 100
+        End Get
+    End Property
+
 End Class
 
 End Namespace

@@ -926,6 +926,21 @@ Partial Class PVModul
         Me.updateImage()
     End Sub
 
+    ''' <summary>Waagrechte Lage der Verankerung des Moduls in mm (sein linker Rand, PositionInMM.X); die Ballastzonen der Aufstaenderung pruefen sie gegen die Feldgrenzen in mm.</summary>
+    Public ReadOnly Property Verankerung As Single
+        Get
+            Return Me.PositionInMM.X
+        End Get
+    End Property
+
+    ''' <summary>Reihe und Spalte des Moduls in seinem Modulfeld (ab 1 gezaehlt, Reihen von oben, Spalten von links), wie das Gestellsystem sie beim Einteilen des Feldes setzt.</summary>
+    Public Property IndexReihe As Integer
+
+    Public Property IndexSpalte As Integer
+
+    ''' <summary>Das Modul haelt nur einen Platz frei (kein echtes Modul); die Buegelsetzung uebergeht solche Module.</summary>
+    Public Property IstPlatzhalter As Boolean
+
 End Class
 
 End Namespace
