@@ -28,11 +28,11 @@ Partial Public Class EinlegesystemZweilagig
                 Dim BefestigungsPunkt As RafterPoint
                 If Not getSegment Then
                     'Grundschienenmitte
-                    Befestigungshoehe = New PointF(CSng(grundschiene.Pos.X + grundschiene.Size.Width * 0.5), CSng(CDbl(konstruktion.getMaxY(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.getMaxY(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
                 Else
                     ' The point sits half an overhang to the right of the member's MaxX, at half
                     ' an overhang below the rail's top.
-                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.getMaxX) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.Pos.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.getMaxX) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
                 End If
 
                 BefestigungsPunkt = New RafterPoint(Befestigungshoehe, mDach.Pos.Y, mDach, -1, 10)
@@ -116,8 +116,8 @@ Partial Public Class EinlegesystemZweilagig
                                 Abstand = Math.Abs(mod1.getMinX - CSng(neueSeg1Kon.getMaxX))
                                 ' Moving the rail left by Abstand and widening it by the same
                                 ' amount keeps its right end where it was.
-                                schiene.Pos = New PointF(schiene.Pos.X - Abstand, schiene.Pos.Y)
-                                schiene.Size = New SizeF(schiene.Size.Width + Abstand, schiene.Size.Height)
+                                schiene.positionInCM = New PointF(schiene.positionInCM.X - Abstand, schiene.positionInCM.Y)
+                                schiene.RailSize = New SizeF(schiene.RailSize.Width + Abstand, schiene.RailSize.Height)
                             Next
                         Next
                     End If
@@ -134,7 +134,7 @@ Partial Public Class EinlegesystemZweilagig
                             For Each schiene As Rail In getModultraegerUnterModul(mod2)
                                 Dim Abstand As Single = Math.Abs(mod2.getMaxX - CSng(neueSeg2Kon.getMinX))
                                 ' Extending to the right only needs a wider rail, so Pos stays.
-                                schiene.Size = New SizeF(schiene.Size.Width + Abstand, schiene.Size.Height)
+                                schiene.RailSize = New SizeF(schiene.RailSize.Width + Abstand, schiene.RailSize.Height)
                             Next
                         Next
 
@@ -160,8 +160,8 @@ Partial Public Class EinlegesystemZweilagig
                             For Each schiene As Rail In getModultraegerUnterModul(mod1)
                                 Dim Abstand As Single
                                 Abstand = Math.Abs(mod1.getMinY - CSng(neueSeg1Kon.getMaxY(True)))
-                                schiene.Pos = New PointF(schiene.Pos.X, schiene.Pos.Y - Abstand)
-                                schiene.Size = New SizeF(schiene.Size.Width, schiene.Size.Height + Abstand)
+                                schiene.positionInCM = New PointF(schiene.positionInCM.X, schiene.positionInCM.Y - Abstand)
+                                schiene.RailSize = New SizeF(schiene.RailSize.Width, schiene.RailSize.Height + Abstand)
                             Next
                         Next
                     End If
@@ -175,7 +175,7 @@ Partial Public Class EinlegesystemZweilagig
                             For Each schiene As Rail In getModultraegerUnterModul(mod2)
                                 Dim Abstand As Single
                                 Abstand = Math.Abs(mod2.getMaxY - CSng(neueSeg2Kon.getMinY(True)))
-                                schiene.Size = New SizeF(schiene.Size.Width, schiene.Size.Height + Abstand)
+                                schiene.RailSize = New SizeF(schiene.RailSize.Width, schiene.RailSize.Height + Abstand)
                             Next
                         Next
                     End If

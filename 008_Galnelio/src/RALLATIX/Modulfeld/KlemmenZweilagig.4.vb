@@ -80,9 +80,9 @@ Partial Public Class KlemmenZweilagig
                     ' Overhanging systems run their rails along Y, so points advance in Y.
                     ' Otherwise they advance in X.
                     If Me.isUeberhaengendesMontagesystem Then
-                        punktLage = New PointF(leiste.Location_UTM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.Location_UTM.Y + minAbstM * 100 + i * punktAbstand_cm)
+                        punktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + minAbstM * 100 + i * punktAbstand_cm)
                     Else
-                        punktLage = New PointF(leiste.Location_UTM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        punktLage = New PointF(leiste.positionInCM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
                     Dim Befestigungspunkt As New RafterPoint(punktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
@@ -98,9 +98,9 @@ Partial Public Class KlemmenZweilagig
                 Dim randPunktLage As PointF = Nothing
                 For j As Integer = 0 To anzahlPunkte - 1
                     If Me.isUeberhaengendesMontagesystem Then
-                        randPunktLage = New PointF(leiste.Location_UTM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.Location_UTM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
+                        randPunktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
                     Else
-                        randPunktLage = New PointF(leiste.Location_UTM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        randPunktLage = New PointF(leiste.positionInCM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
                     Dim randBefestigungspunkt As New RafterPoint(randPunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
@@ -136,9 +136,9 @@ Partial Public Class KlemmenZweilagig
             For Each m As Dachkonstruktion In Modultraeger
                 Dim neuerBefestigungspunktLage As PointF = Nothing
                 If Me.isUeberhaengendesMontagesystem Then
-                    neuerBefestigungspunktLage = New PointF(m.Position_X + DatenZeichnung.RafterPoint_Hoehe * 0.5, g.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                    neuerBefestigungspunktLage = New PointF(m.Position_X + DatenZeichnung.RafterPoint_Hoehe * 0.5, g.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                 Else
-                    neuerBefestigungspunktLage = New PointF(g.Location_UTM.X + g.Size_UTM.Width * 0.5, m.getPosition_Y(True) + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                    neuerBefestigungspunktLage = New PointF(g.positionInCM.X + g.Size_UTM.Width * 0.5, m.getPosition_Y(True) + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                 End If
 
                 neueBefestigungspunkt = New RafterPoint(neuerBefestigungspunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)

@@ -31,7 +31,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     '----------------------------------------------------------------------------
                     If Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Me.getQuerlattung(modul) IsNot Nothing Then
 
-                        If modul.HatLinkeNachbarn AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) IsNot Nothing Then
+                        If modul.hatLinkenNachbar AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) IsNot Nothing Then
                             Me.SetzeBuegelStehend(New PointF(modul.Left_cm, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         Else
                             Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
@@ -41,7 +41,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                             Me.SetzeBuegelStehend(New PointF(CSng(linksOben) + 6, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         End If
 
-                        If modul.HatRechteNachbarn AndAlso Me.getQuerlattung(modul.RechteNachbarn(0)) IsNot Nothing Then
+                        If modul.hatRechtenNachbar AndAlso Me.getQuerlattung(modul.RechteNachbarn(0)) IsNot Nothing Then
                             ' A battened right neighbour shares the edge, so the bracket sits a
                             ' full bracket width inside this module's right edge.
                             Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
@@ -49,17 +49,17 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                             Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 - 6, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         End If
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso modul.HatLinkeNachbarn AndAlso Not modul.LinkeNachbarn(0).IstPlatzhalter AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) Is Nothing Then
+                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso modul.hatLinkenNachbar AndAlso Not modul.LinkeNachbarn(0).IstPlatzhalter AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) Is Nothing Then
 
                         Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.HatLinkeNachbarn Then
+                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatLinkenNachbar Then
 
                         Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.HatRechteNachbarn Then
+                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatRechtenNachbar Then
 
                         Dim rechtsOben As Double = modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(rechtsOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
@@ -78,11 +78,11 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                             ' Other modules leave that edge to their right neighbour.
                             If modul.RechteNachbarn.Count <> 0 Then
                                 ' Skipped next to a placeholder on the left.
-                                If Not modul.HatLinkeNachbarn OrElse Not modul.LinkeNachbarn(0).IstPlatzhalter Then
+                                If Not modul.hatLinkenNachbar OrElse Not modul.LinkeNachbarn(0).IstPlatzhalter Then
                                     Me.SetzeBuegelStehend(New PointF(positionOben, oben), BuegelVariante.Steg)
                                 End If
                             Else
-                                If Not modul.HatLinkeNachbarn OrElse Not modul.LinkeNachbarn(0).IstPlatzhalter Then
+                                If Not modul.hatLinkenNachbar OrElse Not modul.LinkeNachbarn(0).IstPlatzhalter Then
                                     Me.SetzeBuegelStehend(New PointF(positionOben, oben), BuegelVariante.Steg)
                                 End If
                                 Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2, oben), BuegelVariante.Steg)

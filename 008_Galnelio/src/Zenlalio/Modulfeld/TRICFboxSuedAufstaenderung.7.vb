@@ -15,7 +15,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
         ' With no neighbour on a side, that side counts as a free edge, the same as a gap over 5
         ' m.
-        If Not p_AusgangsModul.HatLinkeNachbarn Then
+        If Not p_AusgangsModul.hatLinkenNachbar Then
             p_AusgangsModul.StatusAbstandLinks = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
@@ -64,7 +64,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
         End If
 
-        If Not p_AusgangsModul.HatRechteNachbarn Then
+        If Not p_AusgangsModul.hatRechtenNachbar Then
             p_AusgangsModul.StatusAbstandRechts = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
@@ -105,7 +105,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
         End If
 
-        If Not p_AusgangsModul.HatObereNachbarn Then
+        If Not p_AusgangsModul.hatOberenNachbar Then
             p_AusgangsModul.StatusAbstandOben = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 
@@ -145,7 +145,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
             Next
         End If
 
-        If Not p_AusgangsModul.HatUntereNachbarn Then
+        If Not p_AusgangsModul.hatUnterenNachbar Then
             p_AusgangsModul.StatusAbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter
         Else
 

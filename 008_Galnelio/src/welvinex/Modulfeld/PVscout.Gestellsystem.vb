@@ -70,8 +70,8 @@ Namespace welvinex.Modulfeld
 		End Sub
 
 		''' <summary>
-		''' Exits without change if a module with the same SortNr is already listed for this
-		''' direction. The match is by SortNr, not by object.
+		''' Exits without change if a module with the same ID is already listed for this
+		''' direction. The match is by ID, not by object.
 		''' </summary>
 		Public Overrides Sub schienenVerlaengern(ByVal p_Modul As Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung)
 			Dim fehler As Boolean = False
@@ -80,28 +80,28 @@ Namespace welvinex.Modulfeld
 			Select Case p_Richtung
 				Case Richtung.LINKS
 					For Each pvm As PVModul In nachLinksVerlaengertePvms
-						If pvm.SortNr = p_Modul.SortNr Then
+						If pvm.ID = p_Modul.ID Then
 							fehler = True
 							Exit For
 						End If
 					Next
 				Case Richtung.RECHTS
 					For Each pvm As PVModul In nachRechtsVerlaengertePvms
-						If pvm.SortNr = p_Modul.SortNr Then
+						If pvm.ID = p_Modul.ID Then
 							fehler = True
 							Exit For
 						End If
 					Next
 				Case Richtung.UNTEN
 					For Each pvm As PVModul In nachUntenVerlaengertePvms
-						If pvm.SortNr = p_Modul.SortNr Then
+						If pvm.ID = p_Modul.ID Then
 							fehler = True
 							Exit For
 						End If
 					Next
 				Case Richtung.OBEN
 					For Each pvm As PVModul In nachObenVerlaengertePvms
-						If pvm.SortNr = p_Modul.SortNr Then
+						If pvm.ID = p_Modul.ID Then
 							fehler = True
 							Exit For
 						End If
@@ -118,9 +118,9 @@ Namespace welvinex.Modulfeld
 
 			Dim verlaengertePvms As New List(Of PVModul)
 			For Each pvmKante As PVModul In moduleGleicherKante
-				' Resolves each edge module by SortNr to this field's own instance, so the flags
+				' Resolves each edge module by ID to this field's own instance, so the flags
 				' and lists below refer to those objects.
-				Dim pvm As PVModul = CType(Me.getModulNachSortNr(pvmKante.SortNr), PVModul)
+				Dim pvm As PVModul = CType(Me.getModul(pvmKante.ID), PVModul)
 				If Me.istVerlaengerungMoeglich(pvm, p_Richtung) Then
 					verlaengertePvms.Add(pvm)
 				End If

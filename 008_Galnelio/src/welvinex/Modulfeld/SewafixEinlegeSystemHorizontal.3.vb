@@ -71,9 +71,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     ' Flat-roof rails run along Y, others along X. Points sit half a fixing width
                     ' across the rail.
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.Position.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.Position.Y + einhalteLaenge * 100 + j * au))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
                     Else
-                        position = New PointF(CSng(schiene.Position.X + einhalteLaenge * 100 + j * au), CSng(schiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
@@ -90,9 +90,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.Position.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.Position.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
                     Else
-                        position = New PointF(CSng(schiene.Position.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
@@ -125,9 +125,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 position = New PointF
 
                 If Me.IstFlachdach Then
-                    position = New PointF(CSng(CDbl(deckLeiste.PositionX) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(CDbl(deckLeiste.PositionX) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 Else
-                    position = New PointF(CSng(grundSchiene.Position.X + grundSchiene.Size.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(grundSchiene.positionInCM.X + grundSchiene.RailSize.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 End If
 
                 punkt = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)

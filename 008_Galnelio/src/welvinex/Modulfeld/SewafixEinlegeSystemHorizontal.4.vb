@@ -52,8 +52,8 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                                 ' Moving X left and widening by the same amount keeps the right
                                 ' end fixed. Example: Left_cm 200 and dk.Ende_cm 180 give 20, so X
                                 ' drops by 20 and the width grows by 20.
-                                kw.PositionRoh_cm = New Drawing.PointF(kw.PositionRoh_cm.X - kw_vers_cm, kw.PositionRoh_cm.Y)
-                                kw.GroesseRoh_cm = New Drawing.SizeF(kw.GroesseRoh_cm.Width + kw_vers_cm, kw.GroesseRoh_cm.Height)
+                                kw.positionInCM = New Drawing.PointF(kw.positionInCM.X - kw_vers_cm, kw.positionInCM.Y)
+                                kw.RailSize = New Drawing.SizeF(kw.RailSize.Width + kw_vers_cm, kw.RailSize.Height)
                             Next
                         Next
                     End If
@@ -70,7 +70,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                                 ' Only the width grows here, so the left end stays put and the
                                 ' rail reaches right toward dk.Start_cm.
                                 Dim kw_vers_cm As Single = Math.Abs(mdl.Right_cm - dk.Start_cm)
-                                kw.GroesseRoh_cm = New Drawing.SizeF(kw.GroesseRoh_cm.Width + kw_vers_cm, kw.GroesseRoh_cm.Height)
+                                kw.RailSize = New Drawing.SizeF(kw.RailSize.Width + kw_vers_cm, kw.RailSize.Height)
                             Next
                         Next
                     End If
@@ -98,8 +98,8 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                                 ' This is the left-side step turned vertical. Y moves up and the
                                 ' height grows by the same amount, so the bottom end stays fixed.
                                 Dim kw_vers_cm As Single = Math.Abs(mdl.Top_cm - dk.Start_cm_MitUeberstand(True))
-                                kw.PositionRoh_cm = New Drawing.PointF(kw.PositionRoh_cm.X, kw.PositionRoh_cm.Y - kw_vers_cm)
-                                kw.GroesseRoh_cm = New Drawing.SizeF(kw.GroesseRoh_cm.Width, kw.GroesseRoh_cm.Height + kw_vers_cm)
+                                kw.positionInCM = New Drawing.PointF(kw.positionInCM.X, kw.positionInCM.Y - kw_vers_cm)
+                                kw.RailSize = New Drawing.SizeF(kw.RailSize.Width, kw.RailSize.Height + kw_vers_cm)
                             Next
                         Next
                     End If
@@ -115,7 +115,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                                 ' Only the height grows, so the top end stays put and the rail
                                 ' reaches down toward the structure end with overhang.
                                 Dim kw_vers_cm As Single = Math.Abs(mdl.Bottom_cm - dk.Ende_cm_MitUeberstand(True))
-                                kw.GroesseRoh_cm = New Drawing.SizeF(kw.GroesseRoh_cm.Width, kw.GroesseRoh_cm.Height + kw_vers_cm)
+                                kw.RailSize = New Drawing.SizeF(kw.RailSize.Width, kw.RailSize.Height + kw_vers_cm)
                             Next
                         Next
                     End If

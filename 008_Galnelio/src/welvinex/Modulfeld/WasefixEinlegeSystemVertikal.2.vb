@@ -39,7 +39,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
         randAbstand = CDbl(Montagesystem.Randabstand)
         gesamtLaenge = 0
         For Each grundschiene As Rail In GrundSchienen
-            gesamtLaenge = gesamtLaenge + grundschiene.LaengeM - randAbstand * 2
+            gesamtLaenge = gesamtLaenge + grundschiene.Laenge_m - randAbstand * 2
         Next
         ' Usable length of all base rails divided by the theoretical hook count for the area. If
         ' that count rounds to 0, the division yields infinity rather than an error, and every
@@ -52,13 +52,13 @@ Partial Public Class WasefixEinlegeSystemVertikal
             Dim mindestAbstand As Double = 0.1
             ' Reset for each rail, because the spreading below overwrites randAbstand.
             randAbstand = CDbl(Montagesystem.Randabstand)
-            Dim schienenLaenge As Double = schiene.LaengeM
+            Dim schienenLaenge As Double = schiene.Laenge_m
             ' At least two points per rail, rounded up. Example: 5 m rail, 0.3 m edge, 1.2 m
             ' spacing gives 4.4 / 1.2 + 1 = 4.67, so 5 points.
             Dim anzahl As Integer = CInt(System.Math.Ceiling(System.Math.Max((schienenLaenge - 2 * randAbstand) / maxAbstand + 1, 2)))
             ' Compared with Randbereich below, so both edge distances must be in its unit.
-            Dim abstandOben As Double = System.Math.Abs(Dach.ObererRand / 10 - schiene.FakeTop) / 100
-            Dim abstandUnten As Double = System.Math.Abs(Dach.UntererRand / 10 - schiene.FakeBottom) / 100
+            Dim abstandOben As Double = System.Math.Abs(Dach.ObererRand / 10 - schiene.Top_cm) / 100
+            Dim abstandUnten As Double = System.Math.Abs(Dach.UntererRand / 10 - schiene.Bottom_cm) / 100
 
             'im Randbereich mehr Befestigungsmittel setzen
             If abstandOben <= Randbereich OrElse abstandUnten <= Randbereich Then
@@ -79,9 +79,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Dim punkt As PointF = Nothing
                 For i As Integer = 0 To anzahl - 1
                     If SchienenVertikal Then
-                        punkt = New PointF(CSng(schiene.FakePoint.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.FakePoint.Y + randAbstand * 100 + i * abstandCm))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 + i * abstandCm))
                     Else
-                        punkt = New PointF(CSng(schiene.FakePoint.X + randAbstand * 100 + i * abstandCm), CSng(schiene.FakePoint.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 + i * abstandCm), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                     End If
                     Dim befestigung As New RafterPoint(punkt, Dach.Massstab, Dach, -1, 10)
                     befestigung.Visible = True
@@ -96,9 +96,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Dim punkt As PointF = Nothing
                 For j As Integer = 0 To anzahl - 1
                     If SchienenVertikal Then
-                        punkt = New PointF(CSng(schiene.FakePoint.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.FakePoint.Y + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.positionInCM.Y + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100))
                     Else
-                        punkt = New PointF(CSng(schiene.FakePoint.X + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100), CSng(schiene.FakePoint.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                     End If
                     Dim befestigung As New RafterPoint(punkt, Dach.Massstab, Dach, -1, 10)
                     befestigung.Visible = True
@@ -128,9 +128,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
             For Each dk In result
                 stempelKoordinaten = Nothing
                 If SchienenVertikal Then
-                    stempelKoordinaten = New PointF(CSng(CDbl(dk.MinX) + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(gs.FakePoint.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                    stempelKoordinaten = New PointF(CSng(CDbl(dk.MinX) + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(gs.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 Else
-                    stempelKoordinaten = New PointF(CSng(gs.FakePoint.X + gs.FakeSize.Width * 0.5), CSng(CDbl(dk.getMinY(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                    stempelKoordinaten = New PointF(CSng(gs.positionInCM.X + gs.RailSize.Width * 0.5), CSng(CDbl(dk.getMinY(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 End If
                 Dim befestigungspunkt As New RafterPoint(stempelKoordinaten, Dach.Massstab, Dach, -1, 10)
                 befestigungspunkt.Visible = True

@@ -81,7 +81,7 @@ Namespace welvinex.Modulfeld
                                     ' by 20.
                                     Dim _dxo As Single = _modul.MP_Reihe_Oben_in_cm - _dkkontrukt.Hoehe_in_cm
                                     _modulschiene.Location = New PointF(_modulschiene.Location.X - _dxo, _modulschiene.Location.Y)
-                                    _modulschiene.Size = New SizeF(_modulschiene.Size.Width + _dxo, _modulschiene.Size.Height)
+                                    _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxo, _modulschiene.RailSize.Height)
 
                                 Next
 
@@ -106,7 +106,7 @@ Namespace welvinex.Modulfeld
                                     ' Only the width grows here and the location is unchanged, so
                                     ' the rail extends toward the lower edge.
                                     Dim _dxu As Single = _modul.MP_Reihe_Unten_in_cm - _dkkontrukt.Position_y_cm
-                                    _modulschiene.Size = New SizeF(_modulschiene.Size.Width + _dxu, _modulschiene.Size.Height)
+                                    _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxu, _modulschiene.RailSize.Height)
 
                                 Next
 
@@ -143,7 +143,7 @@ Namespace welvinex.Modulfeld
                                     ' back by the overhang and the height grows by it.
                                     Dim _dxl As Single = _modul.MP_Spalte_Links_in_cm - _dkkontrukt.FirstPoint.X
                                     _modulschiene.Location = New PointF(_modulschiene.Location.X, _modulschiene.Location.Y - _dxl)
-                                    _modulschiene.Size = New SizeF(_modulschiene.Size.Width, _modulschiene.Size.Height + _dxl)
+                                    _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxl)
 
                                 Next
 
@@ -166,7 +166,7 @@ Namespace welvinex.Modulfeld
                                     Dim _dxr As Single = _modul.MP_Spalte_Rechts_in_cm - _dkkontrukt.MaxX
                                     ' Only the height grows, so the rail extends toward the right
                                     ' edge.
-                                    _modulschiene.Size = New SizeF(_modulschiene.Size.Width, _modulschiene.Size.Height + _dxr)
+                                    _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxr)
 
                                 Next
 
