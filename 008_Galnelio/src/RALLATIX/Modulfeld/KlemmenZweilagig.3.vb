@@ -54,7 +54,7 @@ Namespace RALLATIX.Modulfeld
                         ' Base rail edges are multiplied by 10 to match the units of the section,
                         ' and the position is divided by 10 again when the rail is built. A base
                         ' rail is taken when its extent overlaps the section at all.
-                        Dim schienen As List(Of Controls.Rail) = New List(Of Controls.Rail)(GrundSchienen).FindAll(Function(s) s.RechterRand * 10 >= abschnitt.Von AndAlso s.LinkerRand * 10 <= abschnitt.Bis)
+                        Dim schienen As List(Of Controls.Rail) = New List(Of Controls.Rail)(GrundSchienen).FindAll(Function(s) s.Right_cm * 10 >= abschnitt.Start AndAlso s.Left_cm * 10 <= abschnitt.Ende)
                         schienen.Sort(New SchienenSorterVonLinksNachRechts)
                         If schienen.Count > 0 Then
                             Dim erst As Controls.Rail = schienen(0)
@@ -63,14 +63,14 @@ Namespace RALLATIX.Modulfeld
                             ' reaches the outer edges of the first and last overlapping base
                             ' rails. If no base rail overlaps, the section keeps its own length
                             ' and a rail is still placed.
-                            If abschnitt.Von > erst.LinkerRand * 10 Then
-                                abschnitt.Von = erst.LinkerRand * 10
+                            If abschnitt.Start > erst.Left_cm * 10 Then
+                                abschnitt.Start = erst.Left_cm * 10
                             End If
-                            If abschnitt.Bis < last.RechterRand * 10 Then
-                                abschnitt.Bis = last.RechterRand * 10
+                            If abschnitt.Ende < last.Right_cm * 10 Then
+                                abschnitt.Ende = last.Right_cm * 10
                             End If
                         End If
-                        Dim position As PointF = New PointF(CSng(abschnitt.Von / 10), CSng(posySchiene.Key / 10))
+                        Dim position As PointF = New PointF(CSng(abschnitt.Start / 10), CSng(posySchiene.Key / 10))
                         ' The rail width is the configured rail width divided by 100.
                         Dim groesse As SizeF = New SizeF(CSng(abschnitt.Laenge / 10), CSng(GetConfiguration().Schienenbreite / 100))
                         Dim neueSchiene As New Controls.Rail(position, Breite, DachElement, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
@@ -107,19 +107,19 @@ Namespace RALLATIX.Modulfeld
                 For Each xyStrecke In xPositionSchienen
                     Dim strecken As List(Of Strecke) = Strecke.bildeStrecken(xyStrecke.Value)
                     For Each abschnitt As Strecke In strecken
-                        Dim schienen As List(Of Controls.Rail) = New List(Of Controls.Rail)(GrundSchienen).FindAll(Function(s) s.UntererRand * 10 >= abschnitt.Von AndAlso s.ObererRand * 10 <= abschnitt.Bis)
+                        Dim schienen As List(Of Controls.Rail) = New List(Of Controls.Rail)(GrundSchienen).FindAll(Function(s) s.Bottom_cm * 10 >= abschnitt.Start AndAlso s.Top_cm * 10 <= abschnitt.Ende)
                         schienen.Sort(New SchienenSorterVonLinksNachRechts)
                         If schienen.Count > 0 Then
                             Dim erst As Controls.Rail = schienen(0)
                             Dim last As Controls.Rail = schienen(schienen.Count - 1)
-                            If abschnitt.Von > erst.ObererRand * 10 Then
-                                abschnitt.Von = erst.ObererRand * 10
+                            If abschnitt.Start > erst.Top_cm * 10 Then
+                                abschnitt.Start = erst.Top_cm * 10
                             End If
-                            If abschnitt.Bis < last.UntererRand * 10 Then
-                                abschnitt.Bis = last.UntererRand * 10
+                            If abschnitt.Ende < last.Bottom_cm * 10 Then
+                                abschnitt.Ende = last.Bottom_cm * 10
                             End If
                         End If
-                        Dim position As PointF = New PointF(CSng(xyStrecke.Key / 10), CSng(abschnitt.Von / 10))
+                        Dim position As PointF = New PointF(CSng(xyStrecke.Key / 10), CSng(abschnitt.Start / 10))
                         Dim groesse As SizeF = New SizeF(CSng(GetConfiguration().Schienenbreite / 100), CSng(abschnitt.Laenge / 10))
                         Dim neueSchiene As New Controls.Rail(position, Breite, DachElement, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
                         neueSchiene.Visible = True

@@ -20,7 +20,7 @@ Partial Public Class KlemmenZweilagig
         'Zuerst wird die nutzbare Gesamtlänge der Grundschienen ermittelt
         Dim minLaengeGrundSchiene As Double = 0
         For Each sch As Rail In GrundSchienen
-            minLaengeGrundSchiene = minLaengeGrundSchiene + sch.Laenge - minAbstM * 2
+            minLaengeGrundSchiene = minLaengeGrundSchiene + sch.Laenge_m - minAbstM * 2
         Next
         ' Average spacing is the usable rail length per module. For example, 12 m usable with 10
         ' modules gives 1.2 m.
@@ -35,7 +35,7 @@ Partial Public Class KlemmenZweilagig
             Dim maxAbstand As Double = minAbstand
             Dim randAbstandMin As Double = 0.1
             minAbstM = CM_m_Modulabstand_min(Modul)
-            Dim schienenLaenge As Double = leiste.Laenge
+            Dim schienenLaenge As Double = leiste.Laenge_m
             ' At least two points. For example, a 4.2 m rail with 0.1 m edge distance and 1.2 m
             ' spacing gives ceil(4.0 / 1.2 + 1) = 5.
             Dim anzahlPunkte As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * minAbstM) / maxAbstand + 1, 2)))
@@ -45,20 +45,20 @@ Partial Public Class KlemmenZweilagig
                 ' Edge values are divided by 10 to match rail coordinates, and the difference by
                 ' 100 to compare with the minimum edge distance.
                 Dim abstandOben As Double = Math.Abs(DachFlaeche.Rand_Oben / 10 - leiste.Oben) / 100
-                Dim abstandUnten As Double = Math.Abs(DachFlaeche.Rand_Unten / 10 - leiste.Unten) / 100
+                Dim abstandUnten As Double = Math.Abs(DachFlaeche.Rand_Unten / 10 - leiste.Bottom_cm) / 100
                 If abstandOben <= Randabstand_Senkrecht_min OrElse abstandUnten <= Randabstand_Senkrecht_min Then
                     ' Ten percent more points, rounded up, so 5 becomes 6 and 2 becomes 3.
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
             ElseIf DatenZeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
                 Dim abstandLinks As Double = Math.Abs(DachFlaeche.Rand_Links / 10 - leiste.Links) / 100
-                Dim abstandRechts As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Rechts) / 100
+                Dim abstandRechts As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Right_cm) / 100
                 If abstandLinks <= Randabstand_Waagrecht_min OrElse abstandRechts <= Randabstand_Waagrecht_min Then
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
             Else
                 ' For other roof types only the right edge is checked.
-                Dim abstandRand As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Rechts) / 100
+                Dim abstandRand As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Right_cm) / 100
                 If abstandRand <= Randabstand_Waagrecht_min Then
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If

@@ -220,8 +220,8 @@ Namespace Zenlalio.Modulfeld
                         ' Stretches are joined when the gap between the current end and the next
                         ' start is at most the between-module rail width, converted from metres to
                         ' mm.
-                        If Math.Abs(ph_Strecke.Start - aktuelleStrecke.End) <= CDbl(Me.Gestellsystem.Modulmontagesystem.getSchienenbreiteZwischenModulenInM(False) * 1000) Then
-                            aktuelleStrecke = New Strecke(aktuelleStrecke.Start, ph_Strecke.End)
+                        If Math.Abs(ph_Strecke.Start - aktuelleStrecke.Ende) <= CDbl(Me.Gestellsystem.Modulmontagesystem.getSchienenbreiteZwischenModulenInM(False) * 1000) Then
+                            aktuelleStrecke = New Strecke(aktuelleStrecke.Start, ph_Strecke.Ende)
                         Else
                             zusammengefassteStrecken.Add(aktuelleStrecke)
                             aktuelleStrecke = ph_Strecke

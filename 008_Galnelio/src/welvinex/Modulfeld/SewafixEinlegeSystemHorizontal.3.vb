@@ -29,7 +29,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
         laenge = 0
 
         For Each schiene As Rail In Me.GrundSchienen
-            laenge = laenge + schiene.RechteckLaenge - einhalteLaenge * 2
+            laenge = laenge + schiene.Laenge_m - einhalteLaenge * 2
         Next
 
         ' Target spacing is usable rail length over hook count, e.g. 10 m over CInt(20 m² × 2 per
@@ -42,14 +42,14 @@ Partial Public Class SewafixEinlegeSystemHorizontal
             Dim randAbstand As Double = 0.1
             ' Reset for each rail because the first branch below overwrites it.
             einhalteLaenge = CDbl(Me.Gestelldaten.Einhaltelaenge)
-            Dim schienenLaenge As Double = schiene.RechteckLaenge
+            Dim schienenLaenge As Double = schiene.Laenge_m
 
             ' Never fewer than 2 points, e.g. (4.0 − 2 × 0.2) / 0.9 + 1 = 5.
             Dim anzSchienen As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * einhalteLaenge) / abstand + 1, 2)))
             ' Roof edges are scaled by 1/10 into rail coordinates, then by 1/100 into the unit of
             ' Randabstand.
-            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Rechts) / 100
-            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Unten) / 100
+            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Right_cm) / 100
+            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Bottom_cm) / 100
 
             If abstandRechts <= Me.Randabstand OrElse abstandUnten <= Me.Randabstand Then
                 ' Ten percent more points, rounded up, e.g. 5 becomes 6.
