@@ -28,11 +28,11 @@ Partial Public Class EinlegesystemZweilagig
                 Dim BefestigungsPunkt As RafterPoint
                 If Not getSegment Then
                     'Grundschienenmitte
-                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.getMaxY(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
                 Else
                     ' The point sits half an overhang to the right of the member's MaxX, at half
                     ' an overhang below the rail's top.
-                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.getMaxX) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.right_cm) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
                 End If
 
                 BefestigungsPunkt = New RafterPoint(Befestigungshoehe, mDach.Pos.Y, mDach, -1, 10)
@@ -80,15 +80,15 @@ Partial Public Class EinlegesystemZweilagig
         For Each fehlerModul In FehlerhafteModule
 
             If getHorizontal Then
-                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.getMinX, Double)) Then
-                    sortedListFehlerhafteModule.Add(CType(fehlerModul.getMinX, Double), New List(Of PVModul))
+                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.Left_cm, Double)) Then
+                    sortedListFehlerhafteModule.Add(CType(fehlerModul.Left_cm, Double), New List(Of PVModul))
                 End If
-                sortedListFehlerhafteModule(CType(fehlerModul.getMinX, Double)).Add(fehlerModul)
+                sortedListFehlerhafteModule(CType(fehlerModul.Left_cm, Double)).Add(fehlerModul)
             Else
-                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.getMinY, Double)) Then
-                    sortedListFehlerhafteModule.Add(CType(fehlerModul.getMinY, Double), New List(Of PVModul))
+                If Not sortedListFehlerhafteModule.ContainsKey(CType(fehlerModul.Top_cm, Double)) Then
+                    sortedListFehlerhafteModule.Add(CType(fehlerModul.Top_cm, Double), New List(Of PVModul))
                 End If
-                sortedListFehlerhafteModule(CType(fehlerModul.getMinY, Double)).Add(fehlerModul)
+                sortedListFehlerhafteModule(CType(fehlerModul.Top_cm, Double)).Add(fehlerModul)
             End If
 
         Next
@@ -102,7 +102,7 @@ Partial Public Class EinlegesystemZweilagig
                 ' for the whole group.
                 If Not kp(0).isLeftmodul Then
                     ' Dachkonstruktion an der linken Seite finden
-                    neueSeg1Kon = getDachkonstruktionAm(kp(0).getMinX, True, getSegment, DachKonstruktionen(0).Typ)
+                    neueSeg1Kon = getDachkonstruktionAm(kp(0).Left_cm, True, getSegment, DachKonstruktionen(0).Typ)
                     If neueSeg1Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -113,7 +113,7 @@ Partial Public Class EinlegesystemZweilagig
                                 Dim Abstand As Single
                                 ' Math.Abs means the rail is always lengthened, whichever side of
                                 ' the module edge the member lies on.
-                                Abstand = Math.Abs(mod1.getMinX - CSng(neueSeg1Kon.getMaxX))
+                                Abstand = Math.Abs(mod1.Left_cm - CSng(neueSeg1Kon.right_cm))
                                 ' Moving the rail left by Abstand and widening it by the same
                                 ' amount keeps its right end where it was.
                                 schiene.positionInCM = New PointF(schiene.positionInCM.X - Abstand, schiene.positionInCM.Y)
@@ -124,7 +124,7 @@ Partial Public Class EinlegesystemZweilagig
                 End If
                 If Not kp(0).isRightModul Then
                     ' Dachkonstruktion an der rechten Seite finden
-                    neueSeg2Kon = getDachkonstruktionAm(kp(0).getMaxX - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
+                    neueSeg2Kon = getDachkonstruktionAm(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
                     If neueSeg2Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
@@ -132,7 +132,7 @@ Partial Public Class EinlegesystemZweilagig
                         ' Schienen verlängern
                         For Each mod2 As PVModul In kp
                             For Each schiene As Rail In getModultraegerUnterModul(mod2)
-                                Dim Abstand As Single = Math.Abs(mod2.getMaxX - CSng(neueSeg2Kon.getMinX))
+                                Dim Abstand As Single = Math.Abs(mod2.Right_cm - CSng(neueSeg2Kon.left_cm))
                                 ' Extending to the right only needs a wider rail, so Pos stays.
                                 schiene.RailSize = New SizeF(schiene.RailSize.Width + Abstand, schiene.RailSize.Height)
                             Next
@@ -144,14 +144,14 @@ Partial Public Class EinlegesystemZweilagig
                 ' Without segments the horizontal field does not lengthen rails. The base rails at
                 ' the module edge are freed instead.
                 If Not kp(0).isLeftmodul Then
-                    setzeGrundTraegerSchienenFrei(kp(0).getMinX, kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Left_cm, kp)
                 End If
                 If Not kp(0).isRightModul Then
-                    setzeGrundTraegerSchienenFrei(kp(0).getMaxX - CSng(mUnterbau.Mindestabstand / 100), kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
                 End If
             ElseIf Not getHorizontal AndAlso Not getSegment Then
                 If Not kp(0).isTopModul Then
-                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).getMinY, True, getSegment, DachKonstruktionen(0).Typ)
+                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).Top_cm, True, getSegment, DachKonstruktionen(0).Typ)
                     'Schienen verlängern
                     If neueSeg1Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -159,7 +159,7 @@ Partial Public Class EinlegesystemZweilagig
                         For Each mod1 As PVModul In kp
                             For Each schiene As Rail In getModultraegerUnterModul(mod1)
                                 Dim Abstand As Single
-                                Abstand = Math.Abs(mod1.getMinY - CSng(neueSeg1Kon.getMaxY(True)))
+                                Abstand = Math.Abs(mod1.Top_cm - CSng(neueSeg1Kon.Bottom_cm(True)))
                                 schiene.positionInCM = New PointF(schiene.positionInCM.X, schiene.positionInCM.Y - Abstand)
                                 schiene.RailSize = New SizeF(schiene.RailSize.Width, schiene.RailSize.Height + Abstand)
                             Next
@@ -167,14 +167,14 @@ Partial Public Class EinlegesystemZweilagig
                     End If
                 End If
                 If Not kp(0).isBottomModul Then
-                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).getMaxY - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
+                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).Typ)
                     If neueSeg2Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
 
                         For Each mod2 As PVModul In kp
                             For Each schiene As Rail In getModultraegerUnterModul(mod2)
                                 Dim Abstand As Single
-                                Abstand = Math.Abs(mod2.getMaxY - CSng(neueSeg2Kon.getMinY(True)))
+                                Abstand = Math.Abs(mod2.Bottom_cm - CSng(neueSeg2Kon.top_cm(True)))
                                 schiene.RailSize = New SizeF(schiene.RailSize.Width, schiene.RailSize.Height + Abstand)
                             Next
                         Next
@@ -182,10 +182,10 @@ Partial Public Class EinlegesystemZweilagig
                 End If
             ElseIf Not getHorizontal AndAlso getSegment Then
                 If Not kp(0).isTopModul Then
-                    setzeGrundTraegerSchienenFrei(kp(0).getMinY, kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Top_cm, kp)
                 End If
                 If Not kp(0).isBottomModul Then
-                    setzeGrundTraegerSchienenFrei(kp(0).getMaxY - CSng(mUnterbau.Mindestabstand / 100), kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
                 End If
 
             End If

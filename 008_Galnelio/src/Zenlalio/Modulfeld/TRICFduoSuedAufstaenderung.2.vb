@@ -33,7 +33,7 @@ Namespace Zenlalio.Modulfeld
                     ModulReihenVonOben(mrh.Y_Oben_mm).Add(mrh)
                 Else
                     Dim l As New System.Collections.Generic.List(Of PVModul)
-                    For Each pv In pvs
+                    For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In pvs
                         ' In the splitting path, entries that are not PVModulTRICF are left out of
                         ' every row.
                         Dim td As Dachzeichnung.Controls.PVModulTRICF = TryCast(pv, Dachzeichnung.Controls.PVModulTRICF)
@@ -89,7 +89,7 @@ Namespace Zenlalio.Modulfeld
                     ModulSpaltenVonLinks(msp.X_Links_mm).Add(msp)
                 Else
                     Dim l As New List(Of PVModul)
-                    For Each pv In pvs
+                    For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In pvs
                         Dim td As Dachzeichnung.Controls.PVModulTRICF = TryCast(pv, Dachzeichnung.Controls.PVModulTRICF)
                         If td IsNot Nothing Then
                             If td.StatusAbstandUnten = Dachzeichnung.Controls.EnumStatusAbstaende.Normal Then

@@ -130,7 +130,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 If SchienenVertikal Then
                     stempelKoordinaten = New PointF(CSng(CDbl(dk.MinX) + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(gs.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 Else
-                    stempelKoordinaten = New PointF(CSng(gs.positionInCM.X + gs.RailSize.Width * 0.5), CSng(CDbl(dk.getMinY(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                    stempelKoordinaten = New PointF(CSng(gs.positionInCM.X + gs.RailSize.Width * 0.5), CSng(CDbl(dk.top_cm(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 End If
                 Dim befestigungspunkt As New RafterPoint(stempelKoordinaten, Dach.Massstab, Dach, -1, 10)
                 befestigungspunkt.Visible = True
