@@ -28,11 +28,11 @@ Partial Public Class EinlegesystemZweilagig
                 Dim BefestigungsPunkt As RafterPoint
                 If Not getSegment Then
                     'Grundschienenmitte
-                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(Me.DatenZeichnung.getOverhang) * 0.5))
                 Else
                     ' The point sits half an overhang to the right of the member's MaxX, at half
                     ' an overhang below the rail's top.
-                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.right_cm) + CDbl(mDatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(mDatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.right_cm) + CDbl(Me.DatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(Me.DatenZeichnung.getOverhang) * 0.5))
                 End If
 
                 BefestigungsPunkt = New RafterPoint(Befestigungshoehe, mDach.Pos.Y, mDach, -1, 10)
@@ -55,9 +55,9 @@ Partial Public Class EinlegesystemZweilagig
         ausgabeDetails = True
         ' Details are turned off only on a purlin roof, when the check is off or the purlin is not
         ' reinforced. Every other roof type keeps them on.
-        If mDatenZeichnung.KragarmPruefungAktiv AndAlso mDatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not mDatenZeichnung.Pfette.IstVerstaerkt Then
+        If Me.DatenZeichnung.KragarmPruefungAktiv AndAlso Me.DatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.Pfette.IstVerstaerkt Then
             ausgabeDetails = False
-        ElseIf mDatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not mDatenZeichnung.KragarmPruefungAktiv Then
+        ElseIf Me.DatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.KragarmPruefungAktiv Then
             ausgabeDetails = False
         End If
         PVModulListe = PvModule
