@@ -397,9 +397,18 @@ Partial Class PVModul
 
     Public Property StrangVerschaltungsIndex As Integer
 
-    Public Property PositionY As Integer
+    ''' <summary>Lage des Moduls in cm (Top_cm/Left_cm), nach der die Modulfelder Reihen und Spalten bilden.</summary>
+    Public ReadOnly Property PositionY As Single
+        Get
+            Return Me.Top_cm
+        End Get
+    End Property
 
-    Public Property PositionX As Integer
+    Public ReadOnly Property PositionX As Single
+        Get
+            Return Me.Left_cm
+        End Get
+    End Property
 
     Public Sub onClick()
     End Sub
