@@ -367,7 +367,7 @@ Partial Public Class KlemmenZweilagig
             For Each keyValuePair In dic
 
 
-                For Each val In keyValuePair.Value
+                For Each val As Strecke In keyValuePair.Value
                     Dim point = New PointF(keyValuePair.Key, val.Start)
                     ' Upright case: the rail width is the full structure width, and its length is
                     ' the span found.
@@ -437,7 +437,7 @@ Partial Public Class KlemmenZweilagig
             For Each keyValuePair In dic
 
 
-                For Each val In keyValuePair.Value
+                For Each val As Strecke In keyValuePair.Value
                     Dim point = New PointF(val.Start, keyValuePair.Key)
                     ' The height is the two-dimensional rail width converted from m to cm, and the
                     ' length is the span found.

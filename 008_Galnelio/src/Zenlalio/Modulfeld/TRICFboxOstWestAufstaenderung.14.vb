@@ -7,7 +7,7 @@ Imports Galnelio.Forms
 Imports Galnelio.Dachzeichnung.Controls
 Namespace Zenlalio.Modulfeld
 Partial Public Class TRICFboxOstWestAufstaenderung
-    Inherits Gestellsystem.StatischesModulfeld
+    Inherits PVscout.Gestellsystem.StatischesModulfeld
     Partial Friend Class fg
         Partial Friend Class fh
             Public anr As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl

@@ -172,7 +172,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 Schienen.Add(t_stuetze)
                 ' Is compares references, so only modules whose UnterGestell is this very support
                 ' instance are grouped, keyed by their area type.
-                Dim t_gruppierungNachReihen As Dictionary(Of BasisGestellZenlalio.Bereich, List(Of Controls.PVModulTRICF)) = (From x1 In convert(PvModule) Where x1.UnterGestell Is t_stuetze Group By BereichModulTYP = x1.TypBereich Into listemod = Group).ToDictionary(Function(x2) x2.BereichModulTYP, Function(x2) x2.listemod.ToList)
+                Dim t_gruppierungNachReihen As Dictionary(Of BasisGestellZenlalio.Bereich, List(Of Controls.PVModulTRICF)) = (From x1 In convert(PvModule) Where x1.Stuetze Is t_stuetze Group By BereichModulTYP = x1.Bereich Into listemod = Group).ToDictionary(Function(x2) x2.BereichModulTYP, Function(x2) x2.listemod.ToList)
                 ' With a single area, two or more modules go through
                 ' FindeModulWelchesMehrAufStuezteLiegt sorted left to right, and a lone module
                 ' gets the support directly.
