@@ -247,7 +247,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             ' A row is all modules with exactly equal Y_Oben_mm. A row of n modules has n - 1
             ' joints with two middle clamps each, so 5 modules give 8 and a single module gives 0.
             Dim dictionary As Dictionary(Of Single, List(Of Controls.PVModul)) =
-                Me.PvModule.OrderBy(Function(x) x.Y_Oben_mm).GroupBy(Of Single)(Function(x) x.Y_Oben_mm).OrderBy(Function(gruppe) gruppe.Key).ToDictionary(Of Single, List(Of Controls.PVModul))(Function(x) x.Key, Function(x) x.OrderBy(Function(y) y.Y_Oben_mm).ToList)
+                Me.PvModule.OrderBy(Function(x) x.PositionInMM.Y).GroupBy(Of Single)(Function(x) x.PositionInMM.Y).OrderBy(Function(gruppe) gruppe.Key).ToDictionary(Of Single, List(Of Controls.PVModul))(Function(x) x.Key, Function(x) x.OrderBy(Function(y) y.PositionInMM.Y).ToList)
 
             For Each liste In dictionary.Values
                 ergebnis += (liste.Count - 1) * 2

@@ -59,11 +59,11 @@ Partial Public Class TRICFboxSuedAufstaenderung
         ' whose Oberkante differs by any amount fall into separate rows. Within a row, modules run
         ' from left to right.
         Dim lst_ausgewaehlteModule As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.PVModul)) = (From m In PvModule
-                                                                                                       Where m.Oberkante > p_ObereBegrenzung_cm AndAlso
+                                                                                                       Where m.Top_cm > p_ObereBegrenzung_cm AndAlso
                                                                                                              m.AbsolutePosition_cmLinks > p_LinkeBegrenzung_cm AndAlso
                                                                                                              m.AbsolutePosition_cmLinks < p_RechteBegrenzung_cm
                                                                                                        Order By m.AbsolutePosition_cmLinks
-                                                                                                       Group By zeile = m.Oberkante Into g = Group
+                                                                                                       Group By zeile = m.Top_cm Into g = Group
                                                                                      Order By zeile).ToDictionary(Function(S) S.zeile, Function(M) M.g.ToList)
 
 
@@ -101,7 +101,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                                                                                                        Where TypeOf m Is Zenlalio.Dachzeichnung.Controls.PVModulTRICF AndAlso
                                                                                                              CType(m, Zenlalio.Dachzeichnung.Controls.PVModulTRICF).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung
                                                                                                        Order By m.AbsolutePosition_cmLinks
-                                                                                                       Group By zeile = m.Oberkante Into g = Group
+                                                                                                       Group By zeile = m.Top_cm Into g = Group
                                                                                      Order By zeile).ToDictionary(Function(S) S.zeile, Function(M) M.g.ToList)
 
         ' Rows are counted from 0 here, but the matrices use 1-based row and column numbers.

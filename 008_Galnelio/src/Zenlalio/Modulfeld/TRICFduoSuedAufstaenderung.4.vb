@@ -47,7 +47,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' example, positions 0, 1000 and 2000 give columns 1, 2 and 3, even if no single row holds
         ' all three.
         b = (From m In PvModule
-             Group By spaltenPos = m.leftInMM Into Group
+             Group By spaltenPos = m.PositionInMM.X Into Group
              Order By spaltenPos
              Select spaltenPos).ToList()
         For spaltenNr = 1 To b.Count
@@ -60,7 +60,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' Numbers the distinct topInMM values from 1, top to bottom. A module joins a row only on
         ' an exactly equal topInMM.
         c = (From m In PvModule
-             Group By reihenPos = m.topInMM Into Group
+             Group By reihenPos = m.PositionInMM.Y Into Group
              Order By reihenPos
              Select reihenPos).ToList()
         For reihenNr = 1 To c.Count
@@ -74,8 +74,8 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' Groups modules into rows by topInMM. The sort before grouping keeps each row ordered by
         ' leftInMM, so j = 0 is the leftmost module of its row.
         reihe = (From m In PvModule
-                 Order By m.leftInMM
-                 Group By reihenPos = m.topInMM Into Group
+                 Order By m.PositionInMM.X
+                 Group By reihenPos = m.PositionInMM.Y Into Group
                  Order By reihenPos).ToDictionary(Function(grp) grp.reihenPos, Function(grp) grp.Group.ToList())
 
         For i = 0 To reihe.Count - 1
@@ -94,11 +94,11 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         daten.IndexSpalte = j + 1
                         ' This is the column within the whole field; IndexSpalte only counts
                         ' positions within this row.
-                        daten.IndexSpalteModulfeld = spaltenDic(pvmTRICF.leftInMM)
-                        daten.IndexReiheModulfeld = reihenDic(pvmTRICF.topInMM)
-                        daten.ModulfeldLinkeKante_cm = reihenliste.Select(Function(m) m.leftInMM).Min()
-                        daten.ModulfeldRechteKante_cm = reihenliste.Select(Function(m) m.rightInMM).Max()
-                        daten.ModulfeldObereKante_cm = pvmTRICF.topInMM
+                        daten.IndexSpalteModulfeld = spaltenDic(pvmTRICF.PositionInMM.X)
+                        daten.IndexReiheModulfeld = reihenDic(pvmTRICF.PositionInMM.Y)
+                        daten.ModulfeldLinkeKante_cm = reihenliste.Select(Function(m) m.PositionInMM.X).Min()
+                        daten.ModulfeldRechteKante_cm = reihenliste.Select(Function(m) m.Right_cm * 10).Max()
+                        daten.ModulfeldObereKante_cm = pvmTRICF.PositionInMM.Y
                         daten.ModulfeldUntereKante_cm = pvmTRICF.bottomInMM
                         ' For example, a Width of 1700 gives 170.
                         daten.Modulbreite_cm = CSng(pvmTRICF.sizeInMM.Width / 10)
@@ -128,9 +128,9 @@ Partial Public Class TRICFduoSuedAufstaenderung
 
                                 If pvmTRICF.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
                                     If pvmTRICF.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
-                                        oben = pvmTRICF.topInMM
-                                        links = pvmTRICF.leftInMM
-                                        rechts = pvmTRICF.rightInMM
+                                        oben = pvmTRICF.PositionInMM.Y
+                                        links = pvmTRICF.PositionInMM.X
+                                        rechts = pvmTRICF.Right_cm * 10
                                         ' Walks the row from its second module, not from this one.
                                         ' It widens rechts over each PVModulTRICF whose bottom gap
                                         ' is also over 5 m and stops at the first one that isn't.
@@ -140,7 +140,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                             pvmNachRechts = TryCast(reihenlisteRechts(indexRechts), PVModulTRICF)
                                             If pvmNachRechts IsNot Nothing Then
                                                 If pvmNachRechts.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
-                                                    rechts = pvmNachRechts.rightInMM
+                                                    rechts = pvmNachRechts.Right_cm * 10
                                                 Else
                                                     Exit For
                                                 End If
@@ -153,9 +153,9 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                     End If
 
                                     If pvmTRICF.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
-                                        oben2 = pvmTRICF.topInMM
-                                        links2 = pvmTRICF.leftInMM
-                                        rechts2 = pvmTRICF.rightInMM
+                                        oben2 = pvmTRICF.PositionInMM.Y
+                                        links2 = pvmTRICF.PositionInMM.X
+                                        rechts2 = pvmTRICF.Right_cm * 10
                                         reihenlisteLinks = reihe.Values.ElementAtOrDefault(i)
                                         ' Same walk towards the left, starting at the
                                         ' second-to-last module.
@@ -163,7 +163,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                             pvmNachLinks = TryCast(reihenlisteLinks(indexLinks), PVModulTRICF)
                                             If pvmNachLinks IsNot Nothing Then
                                                 If pvmNachLinks.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
-                                                    links2 = pvmNachLinks.leftInMM
+                                                    links2 = pvmNachLinks.PositionInMM.X
                                                 Else
                                                     Exit For
                                                 End If

@@ -42,8 +42,8 @@ Namespace Zenlalio.Modulfeld
                 ' The lowest and highest module by lower edge are the ones whose left and right
                 ' distance status is checked. The first row where a requested side is not
                 ' Groesser5Meter ends the search, and that row itself is left unmarked.
-                EvtlGerenderteEck = TryCast(GruppierteModuleAndererArt.OrderBy(Function(pim) pim.UnterkanteModul_cm).First, PVModulTRICF)
-                EvtlGerenderteEck_OS = TryCast(GruppierteModuleAndererArt.OrderByDescending(Function(pim) pim.UnterkanteModul_cm).First, PVModulTRICF)
+                EvtlGerenderteEck = TryCast(GruppierteModuleAndererArt.OrderBy(Function(pim) pim.Bottom_cm).First, PVModulTRICF)
+                EvtlGerenderteEck_OS = TryCast(GruppierteModuleAndererArt.OrderByDescending(Function(pim) pim.Bottom_cm).First, PVModulTRICF)
                 If (p_Links AndAlso EvtlGerenderteEck IsNot Nothing AndAlso EvtlGerenderteEck.StatusAbstandLinks <> EnumStatusAbstaende.Groesser5Meter) OrElse
                         (p_Rechts AndAlso EvtlGerenderteEck_OS IsNot Nothing AndAlso EvtlGerenderteEck_OS.StatusAbstandRechts <> EnumStatusAbstaende.Groesser5Meter) Then
                     Exit For
@@ -109,7 +109,7 @@ Namespace Zenlalio.Modulfeld
                     md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Left_cm).Min
                     md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Right_cm).Max
                     md.ModulfeldObereKante_cm = pvmTF.Top_cm
-                    md.ModulfeldUntereKante_cm = pvmTF.UnterkanteModul_cm
+                    md.ModulfeldUntereKante_cm = pvmTF.Bottom_cm
                     ' sizeInMM is in millimetres; for example, 1000 mm gives 100 cm.
                     md.Modulbreite_cm = CSng(pvmTF.sizeInMM.Width / 10)
 

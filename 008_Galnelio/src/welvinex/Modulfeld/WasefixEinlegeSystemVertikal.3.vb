@@ -27,23 +27,23 @@ Namespace welvinex.Modulfeld
 
                 If (ModulausrichtungHochkant) Then
 
-                    If Not _modullisteJeMPReihe.ContainsKey(_modul.MP_Reihe_Oben_in_cm) Then
+                    If Not _modullisteJeMPReihe.ContainsKey(_modul.Top_cm) Then
 
-                        _modullisteJeMPReihe.Add(_modul.MP_Reihe_Oben_in_cm, New List(Of PVModul)())
+                        _modullisteJeMPReihe.Add(_modul.Top_cm, New List(Of PVModul)())
 
                     End If
 
-                    _modullisteJeMPReihe(_modul.MP_Reihe_Oben_in_cm).Add(_modul)
+                    _modullisteJeMPReihe(_modul.Top_cm).Add(_modul)
 
                 Else
 
-                    If Not _modullisteJeMPReihe.ContainsKey(_modul.MP_Spalte_Links_in_cm) Then
+                    If Not _modullisteJeMPReihe.ContainsKey(_modul.Left_cm) Then
 
-                        _modullisteJeMPReihe.Add(_modul.MP_Spalte_Links_in_cm, New List(Of PVModul)())
+                        _modullisteJeMPReihe.Add(_modul.Left_cm, New List(Of PVModul)())
 
                     End If
 
-                    _modullisteJeMPReihe(_modul.MP_Spalte_Links_in_cm).Add(_modul)
+                    _modullisteJeMPReihe(_modul.Left_cm).Add(_modul)
 
                 End If
 
@@ -65,7 +65,7 @@ Namespace welvinex.Modulfeld
 
                         ' In the shown calls, the second argument is True for the upper or left
                         ' edge and False for the lower or right edge.
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).MP_Reihe_Oben_in_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Top_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -79,7 +79,7 @@ Namespace welvinex.Modulfeld
                                     ' With a module top of 120 and a Hoehe_in_cm of 100, the
                                     ' overhang is 20: the rail X drops by 20 and its width grows
                                     ' by 20.
-                                    Dim _dxo As Single = _modul.MP_Reihe_Oben_in_cm - _dkkontrukt.Hoehe_in_cm
+                                    Dim _dxo As Single = _modul.Top_cm - _dkkontrukt.Hoehe_in_cm
                                     _modulschiene.Location = New PointF(_modulschiene.Location.X - _dxo, _modulschiene.Location.Y)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxo, _modulschiene.RailSize.Height)
 
@@ -94,7 +94,7 @@ Namespace welvinex.Modulfeld
 
                         ' The lower edge is moved in by one rail width, converted from m to cm. A
                         ' width of 0.04 m gives 4 cm.
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).MP_Reihe_Unten_in_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Bottom_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -105,7 +105,7 @@ Namespace welvinex.Modulfeld
 
                                     ' Only the width grows here and the location is unchanged, so
                                     ' the rail extends toward the lower edge.
-                                    Dim _dxu As Single = _modul.MP_Reihe_Unten_in_cm - _dkkontrukt.Position_y_cm
+                                    Dim _dxu As Single = _modul.Bottom_cm - _dkkontrukt.Position_y_cm
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxu, _modulschiene.RailSize.Height)
 
                                 Next
@@ -119,18 +119,18 @@ Namespace welvinex.Modulfeld
                 ElseIf (ModulausrichtungHochkant) AndAlso (Not LinkeSeite) Then
 
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_oben()) Then
-                        Me.setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).MP_Reihe_Oben_in_cm, _listeFehlerhafteMPs)
+                        Me.setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).Top_cm, _listeFehlerhafteMPs)
                     End If
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_unten()) Then
                         ' This uses the same one-rail-width offset as the roof-structure branch.
-                        Me.setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).MP_Reihe_Unten_in_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, _listeFehlerhafteMPs)
+                        Me.setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).Bottom_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, _listeFehlerhafteMPs)
                     End If
 
                 ElseIf (Not ModulausrichtungHochkant) AndAlso (Not LinkeSeite) Then
 
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_links()) Then
 
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).MP_Spalte_Links_in_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Left_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -141,7 +141,7 @@ Namespace welvinex.Modulfeld
 
                                     ' This mirrors the upright case on the other axis: Y moves
                                     ' back by the overhang and the height grows by it.
-                                    Dim _dxl As Single = _modul.MP_Spalte_Links_in_cm - _dkkontrukt.FirstPoint.X
+                                    Dim _dxl As Single = _modul.Left_cm - _dkkontrukt.FirstPoint.X
                                     _modulschiene.Location = New PointF(_modulschiene.Location.X, _modulschiene.Location.Y - _dxl)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxl)
 
@@ -154,7 +154,7 @@ Namespace welvinex.Modulfeld
                     End If
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_rechts()) Then
 
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).MP_Spalte_Rechts_in_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Right_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -163,7 +163,7 @@ Namespace welvinex.Modulfeld
 
                                 For Each _modulschiene In Me.getModultraegerUnterModul(_modul)
 
-                                    Dim _dxr As Single = _modul.MP_Spalte_Rechts_in_cm - _dkkontrukt.MaxX
+                                    Dim _dxr As Single = _modul.Right_cm - _dkkontrukt.MaxX
                                     ' Only the height grows, so the rail extends toward the right
                                     ' edge.
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxr)
@@ -179,10 +179,10 @@ Namespace welvinex.Modulfeld
                 ElseIf (Not ModulausrichtungHochkant) AndAlso (LinkeSeite) Then
 
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_links()) Then
-                        setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).MP_Spalte_Links_in_cm, _listeFehlerhafteMPs)
+                        setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).Left_cm, _listeFehlerhafteMPs)
                     End If
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_rechts()) Then
-                        setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).MP_Spalte_Rechts_in_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, _listeFehlerhafteMPs)
+                        setzeGrundTraegerSchienenFrei(_listeFehlerhafteMPs(0).Right_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, _listeFehlerhafteMPs)
                     End If
 
                 End If
@@ -213,7 +213,7 @@ Namespace welvinex.Modulfeld
 
                 ' The match against the top row edge is exact. If no module matches, the list
                 ' stays empty and no rail is added.
-                Dim _fehlerhafteModuleSGL As IList(Of PVModul) = p_listeModule.FindAll(Function(p__pvmodul) (p__pvmodul.MP_Reihe_Oben_in_cm = p_pos_cm))
+                Dim _fehlerhafteModuleSGL As IList(Of PVModul) = p_listeModule.FindAll(Function(p__pvmodul) (p__pvmodul.Top_cm = p_pos_cm))
 
                 For Each _modul In _fehlerhafteModuleSGL
 
@@ -281,7 +281,7 @@ Namespace welvinex.Modulfeld
                 Dim _listeVerdraengnungsstreckenSGL As New List(Of Strecke)
 
                 Dim _fehlerhafteModuleSGL As IList(Of PVModul) = p_listeModule.FindAll(
-                    Function(p__pvmodul) (p__pvmodul.MP_Spalte_Links_in_cm = p_pos_cm))
+                    Function(p__pvmodul) (p__pvmodul.Left_cm = p_pos_cm))
 
                 For Each _modul In _fehlerhafteModuleSGL
 
