@@ -29,7 +29,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
         laenge = 0
 
         For Each schiene As Rail In Me.GrundSchienen
-            laenge = laenge + schiene.RechteckLaenge - einhalteLaenge * 2
+            laenge = laenge + schiene.Laenge_m - einhalteLaenge * 2
         Next
 
         ' Target spacing is usable rail length over hook count, e.g. 10 m over CInt(20 m² × 2 per
@@ -42,14 +42,14 @@ Partial Public Class SewafixEinlegeSystemHorizontal
             Dim randAbstand As Double = 0.1
             ' Reset for each rail because the first branch below overwrites it.
             einhalteLaenge = CDbl(Me.Gestelldaten.Einhaltelaenge)
-            Dim schienenLaenge As Double = schiene.RechteckLaenge
+            Dim schienenLaenge As Double = schiene.Laenge_m
 
             ' Never fewer than 2 points, e.g. (4.0 − 2 × 0.2) / 0.9 + 1 = 5.
             Dim anzSchienen As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * einhalteLaenge) / abstand + 1, 2)))
             ' Roof edges are scaled by 1/10 into rail coordinates, then by 1/100 into the unit of
             ' Randabstand.
-            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Rechts) / 100
-            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Unten) / 100
+            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Right_cm) / 100
+            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Bottom_cm) / 100
 
             If abstandRechts <= Me.Randabstand OrElse abstandUnten <= Me.Randabstand Then
                 ' Ten percent more points, rounded up, e.g. 5 becomes 6.
@@ -71,9 +71,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     ' Flat-roof rails run along Y, others along X. Points sit half a fixing width
                     ' across the rail.
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.Position.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.Position.Y + einhalteLaenge * 100 + j * au))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
                     Else
-                        position = New PointF(CSng(schiene.Position.X + einhalteLaenge * 100 + j * au), CSng(schiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
@@ -90,9 +90,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.Position.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.Position.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
                     Else
-                        position = New PointF(CSng(schiene.Position.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
@@ -125,9 +125,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 position = New PointF
 
                 If Me.IstFlachdach Then
-                    position = New PointF(CSng(CDbl(deckLeiste.PositionX) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.Position.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(CDbl(deckLeiste.PositionX) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 Else
-                    position = New PointF(CSng(grundSchiene.Position.X + grundSchiene.Size.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(grundSchiene.positionInCM.X + grundSchiene.RailSize.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 End If
 
                 punkt = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
