@@ -107,13 +107,13 @@ Partial Public Class UserGestellsystemRALLATIX
         End If
 
 
-        If gs.ZwischenprofilVertikalTyp IsNot Nothing Then
+        If gs.TraegerProfilArt IsNot Nothing Then
 
             If comboBoxBefestigungTraegerartMt.Items.Count > 0 Then
 
                 For z2 = 0 To comboBoxBefestigungTraegerartMt.Items.Count - 1
 
-                    If DirectCast(comboBoxBefestigungTraegerartMt.Items(z2), RALLATIX.Typ.Schienentyp) = gs.ZwischenprofilVertikalTyp Then
+                    If DirectCast(comboBoxBefestigungTraegerartMt.Items(z2), RALLATIX.Typ.Schienentyp) = gs.TraegerProfilArt Then
 
                         comboBoxBefestigungTraegerartMt.SelectedIndex = z2
 
@@ -138,13 +138,13 @@ Partial Public Class UserGestellsystemRALLATIX
         End If
 
 
-        If gs.ZwischenprofilHorizontalTyp IsNot Nothing Then
+        If gs.GrundProfilArt IsNot Nothing Then
 
             If comboBoxBefestigungTraegerartGt.Items.Count > 0 Then
 
                 For z3 = 0 To comboBoxBefestigungTraegerartGt.Items.Count - 1
 
-                    If DirectCast(comboBoxBefestigungTraegerartGt.Items(z3), RALLATIX.Typ.Schienentyp) = gs.ZwischenprofilHorizontalTyp Then
+                    If DirectCast(comboBoxBefestigungTraegerartGt.Items(z3), RALLATIX.Typ.Schienentyp) = gs.GrundProfilArt Then
 
                         comboBoxBefestigungTraegerartGt.SelectedIndex = z3
 
@@ -278,11 +278,11 @@ Partial Public Class UserGestellsystemRALLATIX
             If comboBoxBefestigungSchraubenlaenge.Enabled Then
 
                 'setzt den Wert von Dachbefestigung
-                gs.Initialize_Dachbefestigung(DirectCast(comboBoxBefestigungSchraubenlaenge.SelectedItem, Galnelio.[Interface].Statik.IDachbefestigung))
+                gs.Dachhaken = DirectCast(comboBoxBefestigungSchraubenlaenge.SelectedItem, Galnelio.[Interface].Statik.IDachbefestigung)
 
             Else
 
-                gs.Initialize_Dachbefestigung(Nothing)
+                gs.Dachhaken = Nothing
 
             End If
 
@@ -291,7 +291,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
 
                 'setzt den Wert von ZtraegerVTyp
-                gs.Initialize_ZtraegerTyp_Vertikal(DirectCast(comboBoxBefestigungTraegerartMt.SelectedItem, RALLATIX.Typ.Schienentyp))
+                gs.TraegerProfilArt = DirectCast(comboBoxBefestigungTraegerartMt.SelectedItem, RALLATIX.Typ.Schienentyp)
 
 
             End If
@@ -300,7 +300,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
 
                 'setzt den Wert von ZtraegerVHorizontal
-                gs.Initialize_ZtraegerTyp_Horizontal(DirectCast(comboBoxBefestigungTraegerartGt.SelectedItem, RALLATIX.Typ.Schienentyp))
+                gs.GrundProfilArt = DirectCast(comboBoxBefestigungTraegerartGt.SelectedItem, RALLATIX.Typ.Schienentyp)
 
             End If
 

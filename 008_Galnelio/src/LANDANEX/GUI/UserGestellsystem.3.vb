@@ -137,6 +137,15 @@ Namespace LANDANEX.GUI
 
             Return gestellsystem
         End Function
+        ''' <summary>
+        ''' Legt in p_Gestellsystem das Gestell mit den Werten der Oberfläche an (erzeugeIGestellsystem in dessen Reihenfolge):
+        ''' die Dachneigung ist die Neigung, Dachkonstruktion und Sonneneinfallswinkel hält das Gestell selbst, die Dacheindeckung
+        ''' kommt aus der Dachzeichnung; Dachhöhe und Flachdach nimmt die Variante nicht auf.
+        ''' </summary>
+        Private Sub konfiguriereGestellsystem(ByVal p_Gestellsystem As PVscout.BaseGestellsystem.LANDANEX, ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Windlast As Decimal, ByVal p_Schneelast As Decimal, ByVal p_Dachhoehe As Decimal, ByVal p_Dachneigung As Decimal, ByVal p_Dachhaken As LANDANEX.Artikel.Haken, ByVal p_Grundtraeger As LANDANEX.Artikel.Schraube, ByVal p_Verbinder As Boolean, ByVal p_Schlitzvorgabe As LANDANEX.Typ.Schienentyp, ByVal p_Kabelverlegetyp As LANDANEX.Typ.Schienentyp, ByVal p_Winkel As Integer, ByVal p_LaengeSchraube As Integer, ByVal p_Klemme As LANDANEX.Artikel.Klemme, ByVal p_ModuleQuer As Boolean, ByVal p_Aufstaenderverkuerzung As Boolean, ByVal p_IstFlachdach As Boolean)
+            p_Gestellsystem.erzeugeIGestellsystem(p_Art, p_Modul, p_Windlast, p_Schneelast, p_Dachneigung, p_Gestellsystem.Dachkonstruktion, p_Dachhaken, p_Grundtraeger, p_Verbinder, p_Schlitzvorgabe, p_Kabelverlegetyp, p_Winkel, p_Gestellsystem.SonnenEinfallwinkel_grad, p_Klemme, p_ModuleQuer, p_Aufstaenderverkuerzung, PVscout.Dachzeichnung.DatenDachzeichnung.AktuelleDaten.Dachdeckung)
+        End Sub
+
 
         ''' <summary>
         ''' Shadows hides Control.Parent. This returns only the form assigned here, independent of

@@ -385,6 +385,19 @@ Public Class IXRATEC
 
     End Sub
 
+    ''' <summary>Nummer des Gestellsystemtyps in der Auswahlliste der Oberfläche (ab 1).</summary>
+    Public Property Typnummer As Integer
+
+    ''' <summary>
+    ''' Legt das Gestell mit den Werten der Oberfläche an (UserGestellsystemIXRATEC.erstelleGestellsystemVonGUI):
+    ''' Trapezblech gilt für die Reduce-Typen, die Schraube zählt, sobald eine gewählt ist, das Druck-Setup (eloxierte
+    ''' Klemmen) gibt eloxiert, Anstell- und Sonneneinfallswinkel und die Materialart kommen von diesem Objekt und der Dachzeichnung.
+    ''' </summary>
+    Public Sub setzeDaten(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Windgeschwindigkeit As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Gebaeudehoehe As Double, ByVal p_Befestigungsmittel As Global.IXRATEC.Artikel.Haken, ByVal p_holzSchraube As Global.IXRATEC.Artikel.Schraube, ByVal p_MontageartZuSessionline As Boolean, ByVal p_ModultraegerSchiene As Global.IXRATEC.Typ.Schienentyp, ByVal p_DruckSetupZB As Boolean, ByVal p_Randabstand As Integer, ByVal p_Pressoffset As Integer, ByVal p_Winkelmaster As Double, ByVal p_Gelaendekategorie As Object)
+        Dim trapezAktiv As Boolean = p_Art = Global.IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_CLASSIC_EINLAGIG_TRAPEZ OrElse p_Art = Global.IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
+        Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, Me.Dachkonstruktion, trapezAktiv, p_Befestigungsmittel, p_holzSchraube, p_holzSchraube IsNot Nothing, p_ModultraegerSchiene, p_DruckSetupZB, Me.SonnenEinfallwinkel_grad, Me.Anstellwinkel_grad, 0, PVscout.Dachzeichnung.DatenDachzeichnung.AktuelleDaten.Materialart)
+    End Sub
+
     ''' <summary>
     ''' Methode zum Erzeugen des realen IGestellsystem
     ''' </summary>

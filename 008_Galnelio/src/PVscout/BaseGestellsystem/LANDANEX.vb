@@ -335,6 +335,12 @@ Public Class LANDANEX
 
 #End Region
 
+    ''' <summary>Nummer des Gestellsystemtyps in der Auswahlliste der Oberfläche (ab 1).</summary>
+    Public Property Typnummer As Integer
+
+    ''' <summary>Länge der Schraube, wie das Feld des Gestellsystem-Dialogs sie angibt.</summary>
+    Public Property Schraubenlaenge As Integer
+
     Public Sub erzeugeIGestellsystem(ByVal p_Art As Galnelio.Typ.Gestellsystem, _
                                            ByVal p_modul As Galnelio.Artikel.PVModul, _
                                            ByVal p_Winddruck_kN_m2 As Decimal, _

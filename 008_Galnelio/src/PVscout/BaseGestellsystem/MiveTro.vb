@@ -342,6 +342,27 @@ Namespace PVscout.BaseGestellsystem
         End Sub
 
 
+        ''' <summary>Nummer des Gestellsystems in der Auswahlliste der Oberfläche (ab 1).</summary>
+        Public Property GestellsystemNummer As Integer
+
+        ''' <summary>
+        ''' Legt das Gestell mit den Werten der Oberfläche an (UserGestellsystemMiveTro.erstelleGestellsystemVonGUI):
+        ''' die Neigung kommt aus derselben Dachzeichnung, Trapezblech aus der Dacheindeckung, die Belegung ist jede x-te
+        ''' Dachkonstruktion, die Ausrichtung der Sonneneinfallswinkel, die Aufständerung die Breite des Revisionsgangs (Ost-West).
+        ''' </summary>
+        Public Sub init(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Skalierungsfaktor As Decimal,
+            ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion,
+            ByVal p_Befestigungsmittel As Global.MiveTro.Artikel.Haken, ByVal p_holzSchraube As Global.MiveTro.Artikel.Schraube, ByVal p_SonderbefestigungUndZiegelEntfernen As Boolean,
+            ByVal p_ModultraegerSchiene As Global.MiveTro.Typ.Schienentyp, ByVal p_GrundtraegerSchiene As Global.MiveTro.Typ.Schienentyp, ByVal p_eloxiert As Boolean,
+            ByVal p_Belegung As Integer, ByVal p_Ausrichtung As Integer, ByVal p_Anstellwinkel As Integer,
+            ByVal p_IstBautenschutzAusParameterEinfuegen As Boolean, ByVal p_BautenSchutz As Global.MiveTro.Typ.Bautenschutz, ByVal p_Aufstaenderung As Double)
+            Dim bautenschutz As Global.MiveTro.Typ.Bautenschutz = Nothing
+            If p_IstBautenschutzAusParameterEinfuegen Then bautenschutz = p_BautenSchutz
+            Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, CDec(PVscout.Dachzeichnung.DatenDachzeichnung.getInstanz().Dachneigung), p_Dachkonstruktion,
+                                     p_Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH, p_Befestigungsmittel, p_holzSchraube, p_SonderbefestigungUndZiegelEntfernen,
+                                     p_ModultraegerSchiene, p_GrundtraegerSchiene, p_eloxiert, p_Belegung, p_Ausrichtung, p_Anstellwinkel, False, bautenschutz, p_Aufstaenderung)
+        End Sub
+
         Public Function Clone() As Object Implements System.ICloneable.Clone
 
             Return Nothing

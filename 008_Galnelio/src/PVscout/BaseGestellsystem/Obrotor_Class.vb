@@ -147,6 +147,15 @@ Namespace PVscout.BaseGestellsystem
         End Sub
 
         ''' <summary>
+        ''' Legt das Gestell mit den Werten der Oberfläche an (UserGestellsystemObrotor.erstelleGestellsystemVonGUI).
+        ''' Art, Modul, Lasten, Neigung, Anstellwinkel, Bautenschutz, Befestiger und HF/QF gehen an erzeugeIGestellsystem;
+        ''' Attika, Optionen und Steingrößen bleiben, wie dieses Objekt sie hält; die Reihenteilung wird neu bestimmt.
+        ''' </summary>
+        Public Sub ini(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Gebaeudehoehe As Double, ByVal p_PlzRegion As Integer, ByVal p_Aufstaenderungswinkel As Integer, ByVal p_VorgabeFlaechenanteil As Double, ByVal p_VorgabeAbstandReihen As Double, ByVal p_VorgabeAbstPvModule As Double, ByVal p_VorgabeLL As Double, ByVal p_OptionBSMA As Global.Obrotor.Typ.Bautenschutz, ByVal p_AlleModulTypen As Boolean, ByVal p_ExtraPVModule As Boolean, ByVal p_ReihenJePVModul As Boolean, ByVal p_AnzahlModuleUeberMoeneLandschaft As Integer, ByVal p_AbstandVerbinder As Double, ByVal p_HoeheVorne As Double, ByVal p_HoeheHinten As Double, ByVal p_Befestiger As Global.Obrotor.Typ.BefestigungselementBfmTrapez, ByVal p_istTrapezHF As Boolean, ByVal p_Leicht As Boolean)
+            Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, Galnelio.Typ.Dachkonstruktion.BETONDACH, Me.Sonneneinfallswinkel_Grad, p_Aufstaenderungswinkel, Me.HoeheAttikaNord_mm, Me.HoeheAttikaSued_mm, Me.HoeheAttikaWest_mm, Me.HoeheAttikaOst_mm, p_OptionBSMA, Me.OptionKabelklemmen, Me.OptionErdung, Me.ReihenverbinderGeschraubt, Me.AnzahlBiegeWerkzeuge, 0, Me.SteinGroessePrimaer, Me.SteinGroesseSekondaer, p_Befestiger, p_istTrapezHF, Me.ModultraegerVormontiert)
+        End Sub
+
+        ''' <summary>
         ''' Erzeugt aus den globalen Properties ein neues Gestellsystem
         ''' </summary>
         Public Overloads Sub erzeugeIGestellsystem(ByVal p_iGSys As Galnelio.Interface.Gestellsystem.IGestellsystem)

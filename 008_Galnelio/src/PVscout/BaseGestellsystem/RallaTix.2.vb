@@ -248,6 +248,22 @@ Namespace PVscout.BaseGestellsystem
         ''' Replaces the built system as given. Dachhaken then casts it to BasisGestellRallaTix, so
         ''' it should derive from that class.
         ''' </summary>
+        ''' <summary>Nummer der Montageart in der Auswahlliste der Oberfläche (ab 1).</summary>
+        Public Property Montageart As Integer
+
+        ''' <summary>Montage von der Vorderseite (Haken des Dialogs, von Initialize gesetzt).</summary>
+        Public Property IstVorderseite As Boolean
+
+        ''' <summary>
+        ''' Legt das Gestell mit den Werten der Oberfläche an (UserGestellsystemRALLATIX.erstelleGestellsystemVonGUI):
+        ''' merkt die Vorderseite und erzeugt die Variante wie erzeugeIGestellsystem; Trapezblech kommt aus der Dachzeichnung,
+        ''' die Hammerkopfschraube bleibt, wie sie ist.
+        ''' </summary>
+        Public Sub Initialize(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Dachneigung As Integer, ByVal p_IstVorderseite As Boolean, ByVal p_IstZweilagig As Boolean)
+            Me.IstVorderseite = p_IstVorderseite
+            Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, Me.Dachkonstruktion, Me.Hammerkopfschraube, PVscout.Dachzeichnung.DatenDachzeichnung.AktuelleDaten.Dachdeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH)
+        End Sub
+
         Public Sub erzeugeIGestellsystem(ByVal p_iGSys As Galnelio.Interface.Gestellsystem.IGestellsystem)
             Dim neuesGestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem = p_iGSys
             MyBase.m_IGestellsystem = neuesGestellsystem

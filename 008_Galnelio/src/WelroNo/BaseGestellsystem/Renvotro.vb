@@ -433,6 +433,21 @@ Public Class Renvotro
 
     End Sub
 
+    ''' <summary>
+    ''' Legt das Gestell mit den Werten der Oberfläche an (Renvotro.GUI.UserGestellsystem.erstelleGestellsystemVonGUI):
+    ''' merkt Gebäudehöhe, K-Gestell, Anstellwinkel und Lagenzahl und erzeugt die Variante wie erzeugeIGestellsystem.
+    ''' </summary>
+    Public Sub initialisiere(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Gebaeudehoehe_m As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_Befestigungsmittel As Global.Renvotro.Artikel.Haken, ByVal p_holzSchraube As Global.Renvotro.Artikel.Schraube, ByVal p_KGestell As Boolean, ByVal p_ModultraegerSchiene As Global.Renvotro.Typ.Schienentyp, ByVal p_GrundtraegerSchiene As Global.Renvotro.Typ.Schienentyp, ByVal p_Anstellwinkel_Grad As Integer, ByVal p_PV1Lage_Daecher_n As Integer, ByVal p_Klemme As Global.Renvotro.Artikel.Klemme, ByVal p_HangabtritskraftVernachlaessigbar As Boolean, ByVal p_Wiederkehrintervall As Double, ByVal p_Topograhiebeiwert As Double, ByVal p_Haftreibungsbeiwert As Double, ByVal p_Referenzstaudruck As Double, ByVal p_StandortWeniger10kmVonGrenzeWz1u2Entfernt As Boolean, ByVal p_BasiswindgeschwindigkeitenWz1u2Gemittelt As Boolean, ByVal p_Richtungsfaktor As Double, ByVal p_EntfernungStandortZuNordseeBzwRingkobingFjord_km As Double, ByVal p_GrundwertBasiswindgeschwinigkeitOhneHoeheneinfluss_ms As Double, ByVal p_LiegtSignifikanterGelaendeeinflussVor As Boolean, ByVal p_Gelaendefaktor As Double, ByVal p_GelaendeKorrekturfaktorStadtgebiet As Double, ByVal p_Rauigkeitsfaktor As Double, ByVal p_RauigkeitsKorrekturfaktorStadtgebiet As Double, ByVal p_Turbulenzintensitaet As Double, ByVal p_TurbulenzKorrekturfaktorStadtgebiet As Double)
+        Me.my_Gebaeudehoehe_m = p_Gebaeudehoehe_m
+        Me.my_KGestell = p_KGestell
+        Me.my_Anstellwinkel = p_Anstellwinkel_Grad
+        ' Integer.MinValue: das Feld der Lagenzahl ist ausgeblendet, der bisherige Wert bleibt.
+        If p_PV1Lage_Daecher_n <> Integer.MinValue Then Me.my_PV1Lage_Daecher_n = p_PV1Lage_Daecher_n
+        Me.m_Klemme = p_Klemme
+        ' Die Stockschraube zählt, sobald die Oberfläche eine übergibt; der Anstellwinkel gilt auch als Sonneneinfallswinkel (Ost-West).
+        Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Dachneigung_Grad, Me.Dachkonstruktion, p_Befestigungsmittel, p_holzSchraube, p_holzSchraube IsNot Nothing, p_ModultraegerSchiene, p_GrundtraegerSchiene, p_Anstellwinkel_Grad, p_Anstellwinkel_Grad, p_Klemme, p_HangabtritskraftVernachlaessigbar, p_Wiederkehrintervall, p_Topograhiebeiwert, p_Haftreibungsbeiwert, p_Referenzstaudruck, p_StandortWeniger10kmVonGrenzeWz1u2Entfernt, p_BasiswindgeschwindigkeitenWz1u2Gemittelt, p_Richtungsfaktor, p_EntfernungStandortZuNordseeBzwRingkobingFjord_km, p_GrundwertBasiswindgeschwinigkeitOhneHoeheneinfluss_ms, p_LiegtSignifikanterGelaendeeinflussVor, p_Gelaendefaktor, p_GelaendeKorrekturfaktorStadtgebiet, p_Rauigkeitsfaktor, p_RauigkeitsKorrekturfaktorStadtgebiet, p_Turbulenzintensitaet, p_TurbulenzKorrekturfaktorStadtgebiet)
+    End Sub
+
     Public Sub erzeugeIGestellsystem(ByVal p_iGSys As Galnelio.Interface.Gestellsystem.IGestellsystem)
         Dim m_IGestellsystem As Galnelio.Interface.Gestellsystem.IGestellsystem
         m_IGestellsystem = p_iGSys
@@ -528,6 +543,15 @@ Public Class Renvotro
     End Function
 
 #Region "Properties"
+
+    ''' <summary>Nummer des Gestellsystemtyps (Auswahlliste der Oberfläche, ab 1).</summary>
+    Public my_GestellsystemNr As Integer
+    ''' <summary>Anzahl der PV-Module je Lage auf Dächern (Feld des Gestellsystem-Dialogs).</summary>
+    Public my_PV1Lage_Daecher_n As Integer
+    ''' <summary>Anstellwinkel der Aufständerung in Grad (Integer.MinValue: keiner).</summary>
+    Public my_Anstellwinkel As Integer
+    Public my_Gebaeudehoehe_m As Decimal
+    Public my_KGestell As Boolean
 
 #End Region 'Properties
 
