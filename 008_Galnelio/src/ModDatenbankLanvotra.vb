@@ -9,6 +9,9 @@ Imports Lanvotra.Typ
 
 
 Module ModDatenbankLanvotra
+    ''' <summary>Schlüssel der Kategorie der Befestiger im Trapezblech (Niederdruck-BFM), als Artikelnummer der BefestigungselementBfmTrapez.</summary>
+    Public Const KATEGORIE_SCHRAUBEN_AP_NIEDERDRUCK_BFM As String = "KATEGORIE_SCHRAUBEN_AP_NIEDERDRUCK_BFM"
+
     ''' <summary>
     ''' The lists are private to the module and filled lazily by their getters. They stay in memory
     ''' until reloadLanvotraDatenbanken replaces them.

@@ -32,6 +32,9 @@ Namespace Galnelio.Artikel
         Public Property ArtikelIstVerfuegbar As Boolean = True
         ''' <summary>Ob der Artikel in der Datenbank aktiv ist; inaktive Einträge lassen die Suchen in den Datenbanken aus.</summary>
         Public Property Aktiv As Boolean = True
+        ''' <summary>Schlüssel des XML-Elements der Brandoberfläche, dessen Kinder die Schienen in ihre eigenen Werte lesen.</summary>
+        Public Const c_XML_ELEMENT_BRANDOBERFLAECHE As String = "c_XML_ELEMENT_BRANDOBERFLAECHE"
+
 
         ''' <summary>Die Bezeichnung in den Sprachen (die erste Beschreibung), wie die Importe sie setzen.</summary>
         Public Property ArtikelText As Galnelio.Datentypen.ArtikelText

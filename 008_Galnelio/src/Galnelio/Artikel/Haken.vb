@@ -13,6 +13,11 @@ Namespace Galnelio.Artikel
         Inherits Artikel
         Implements IHaken
 
+        ''' <summary>Schluessel der XML-Elemente, die die Haken der Hersteller in ReadXmlSelect erkennen (Schluessel mit eigenem Namen als Wert).</summary>
+        Protected Const c_XML_ELEMENT_ARTIKEL As String = "c_XML_ELEMENT_ARTIKEL"
+        Protected Const c_XML_ELEMENT_HAKEN As String = "c_XML_ELEMENT_HAKEN"
+        Protected Const c_XML_ELEMENT_SYSTEM As String = "c_XML_ELEMENT_SYSTEM"
+
         Private m_istEinSet As Boolean
         Public Property istEinSet As Boolean
             Get

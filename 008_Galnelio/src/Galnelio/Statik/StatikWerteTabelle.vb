@@ -8,6 +8,8 @@ Namespace Galnelio.Statik
         Inherits Galnelio.BasisKlasse
 
         Protected Const c_XML_ELEMENT_TABELLENDEFINITION As String = "Tabellendefinition"
+        ''' <summary>Schlüssel der Art im Namen einer Statiktabelle, den die Haken durch ihre Tabelle ersetzen (Schlüssel mit eigenem Namen als Wert).</summary>
+        Public Const c_ART_FALTUNGSNACHWEIS As String = "c_ART_FALTUNGSNACHWEIS"
         Protected Const c_XML_ATTRIBUT_MODUS As String = "Modus"
         Protected Const c_XML_ATTRIBUT_KRAGARM1_M As String = "Kragarm1_m"
         Protected Const c_XML_ATTRIBUT_KRAGARM2_M As String = "Kragarm2_m"

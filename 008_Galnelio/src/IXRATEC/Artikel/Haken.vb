@@ -18,6 +18,8 @@ Public Class Haken
     '-------------------------------------------------------------------------------
     Protected Const c_XML_ELEMENT_DACHEINDECKUNG As String = "Dacheindeckung"
 
+    Protected Const c_XML_ELEMENT_MONTAGEEBENEN As String = "c_XML_ELEMENT_MONTAGEEBENEN"
+
 #End Region
 
 #Region "Properties"

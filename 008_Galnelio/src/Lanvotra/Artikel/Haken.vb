@@ -9,6 +9,8 @@ Public Class Haken
     Protected Const c_XML_ELEMENT_STATIKWERTETABELLE As String = "StatikWerteTabelle"
     Protected Const c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN As String = "GeeigneteDacheindeckungstypen"
     Protected Const c_XML_ELEMENT_DACHEINDECKUNG As String = "Dacheindeckung"
+    Protected Const PRODUKT_KEY As String = "PRODUKT_KEY"
+    Protected Const ITEM_KEY As String = "ITEM_KEY"
 
     Public Function getBefestigungsmittelName() As String
         getBefestigungsmittelName = Me.getBeschreibung1

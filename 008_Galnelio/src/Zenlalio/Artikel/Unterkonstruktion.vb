@@ -10,6 +10,7 @@ Namespace Zenlalio.Artikel
 
 
 #Region "Constants"
+    Protected Const c_XML_Artikelstamm As String = "c_XML_Artikelstamm"
     Public Const c_ARTNR_ProfilverbinderP1 As String = "GPV-02-0003-15"
     Public Const c_ARTNR_ProfilverbinderP2 As String = "GPV-02-0003-17"
     Public Const c_ARTNR_ProfilverbinderP3 As String = "GPV-02-0003-19"

@@ -18,6 +18,8 @@ Partial Public Class Schienentyp
     Protected Const c_XML_ELEMENT_KABELKANAL As String = "Kabelkanal"
     Protected Const c_XML_ELEMENT_BEZEICHNUNG As String = "Bezeichnung"
     Protected Const c_XML_ELEMENT_NAMERESOURCESTREAMICON As String = "NameResourceStreamIcon"
+    ''' <summary>Bezeichnung des Schienentyps, nach der Klemmsystem die Teleskopklemmen freigibt (Schluessel mit eigenem Namen als Wert).</summary>
+    Public Const SUPERFLEX As String = "SUPERFLEX"
 
     Protected Const c_XML_ELEMENT_LISTE_BASISSCHIENEN As String = "Basisschienen"
     Protected Const c_XML_ELEMENT_BASISSCHIENE As String = "Basisschiene"
