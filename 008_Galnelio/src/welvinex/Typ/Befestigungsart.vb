@@ -44,15 +44,6 @@ Namespace welvinex.Typ
 #Region "Eigenschaften"
         Private m_TextKey As String
 
-        Public Property TextKey() As String
-            Get
-                Return m_TextKey
-            End Get
-            Set(ByVal value As String)
-                m_TextKey = value
-            End Set
-        End Property
-
         Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements IXmlSerializable.GetSchema
             Return Nothing
         End Function
