@@ -94,7 +94,7 @@ Partial Public Class UserGestellsystem
             For Each h_artikelnummer As String In TRfixEinlagigDachankerKurz
                 ' Article numbers that getHaken does not resolve are skipped, so the list holds no
                 ' empty entries.
-                Dim haken As Zenlalio.Artikel.Haken = CType(getHaken(h_artikelnummer), Zenlalio.Artikel.Haken)
+                Dim haken As Zenlalio.Artikel.Haken = CType(getDatabaseHakenZenlalio(h_artikelnummer), Zenlalio.Artikel.Haken)
                 If haken IsNot Nothing Then
                     Me.cmbDachhaken.Items.Add(haken)
                 End If
@@ -104,7 +104,7 @@ Partial Public Class UserGestellsystem
 
             'Lange Dachanker
             For Each h_artikelnummer As String In TRfixEinlagigDachankerLang
-                Dim haken As Zenlalio.Artikel.Haken = CType(getHaken(h_artikelnummer), Zenlalio.Artikel.Haken)
+                Dim haken As Zenlalio.Artikel.Haken = CType(getDatabaseHakenZenlalio(h_artikelnummer), Zenlalio.Artikel.Haken)
                 If haken IsNot Nothing Then
                     Me.cmbDachhaken.Items.Add(haken)
                 End If
@@ -115,7 +115,7 @@ Partial Public Class UserGestellsystem
         'Befestigungsmittel vorauswählen
         If Me.cmbDachhaken.Items.Count > 0 Then
             If p_Dacheindeckung = Dacheindeckung.ZIEGEL_DACHPFANNE Then
-                Me.cmbDachhaken.SelectedItem = getHaken("")
+                Me.cmbDachhaken.SelectedItem = getDatabaseHakenZenlalio("")
             Else
                 ' Index 0 is the first compatible hook in database order.
                 Me.cmbDachhaken.SelectedIndex = 0
@@ -146,12 +146,12 @@ Partial Public Class UserGestellsystem
         For Each h_schienentyp As Zenlalio.Typ.Schienentyp In ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp()
 
             'Schiene 2
-            If h_schienentyp.Arten.Contains(Zenlalio.Typ.Profilart.Basisprofil) Then
+            If h_schienentyp.Arten.Contains(Galnelio.Typ.Profilart.Basisprofil) Then
                 Me.cmdSchiene2.Items.Add(h_schienentyp)
             End If
 
             'Schiene 1
-            If h_schienentyp.Arten.Contains(Zenlalio.Typ.Profilart.Modultraegerprofil) Then
+            If h_schienentyp.Arten.Contains(Galnelio.Typ.Profilart.Modultraegerprofil) Then
                 If CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ OrElse CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
                     If h_schienentyp.Bezeichnung = "" Then
                         Me.cmdSchiene1.Items.Add(h_schienentyp)
@@ -167,7 +167,7 @@ Partial Public Class UserGestellsystem
         'Ohne Auswahl "kein Profil" vorauswählen
         If Me.cmdSchiene1.Items.Count > 0 AndAlso Me.cmdSchiene1.SelectedIndex = -1 Then
 
-            Dim KeinProfil As Zenlalio.Typ.Schienentyp = CType(getSchienentyp(""), Zenlalio.Typ.Schienentyp)
+            Dim KeinProfil As Zenlalio.Typ.Schienentyp = getDatabase_ZenlalioSchienentyp("")
 
             ' Directly after Clear no item is selected, so this preselection runs whenever both
             ' lists were filled.
@@ -210,6 +210,16 @@ Partial Public Class UserGestellsystem
 
     End Sub
 
+    ''' <summary>Der in der Auswahl der ersten Schiene (Modulträgerprofil) gewählte Schienentyp, Nothing ohne Auswahl.</summary>
+    Private Function getSchiene1() As Object
+        Return Me.cmdSchiene1.SelectedItem
+    End Function
+
+    ''' <summary>Der in der Auswahl der zweiten Schiene (Basisprofil) gewählte Schienentyp, Nothing ohne Auswahl.</summary>
+    Private Function getSchiene2() As Object
+        Return Me.cmdSchiene2.SelectedItem
+    End Function
+
     ''' <summary>
     ''' Passt die Schienenlänge an, nachdem die neue schiene ausgewählt wurde.
     ''' </summary>
@@ -224,7 +234,7 @@ Partial Public Class UserGestellsystem
 
             ' Lengths keep database order and duplicates are not removed, so the first database
             ' entry is the default.
-            Dim h_schienenlaengen As List(Of Double) = (From h_schiene In ModDatenbankZenlalio.getDatabaseSchieneZenlalio() Where h_schiene.Schienentyp = p_Schienentyp Select h_schiene.Laenge).ToList()
+            Dim h_schienenlaengen As List(Of Double) = (From h_schiene In ModDatenbankZenlalio.getDatabaseSchieneZenlalio() Where h_schiene.Schienentyp = p_Schienentyp Select h_schiene.SchienenLaenge_mm).ToList()
             Dim h_laenge As Decimal
             For Each h_einzelneSchienenlaenge As Double In h_schienenlaengen
                 ' Decimal division keeps the shown length exact in base ten, e.g. 4400 becomes 4.4

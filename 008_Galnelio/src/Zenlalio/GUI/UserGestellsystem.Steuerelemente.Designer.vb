@@ -13,6 +13,9 @@ Partial Class UserGestellsystem
     Friend WithEvents cbSchraegdachModultraeger As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbDachhaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbGestellsystem As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmdSchiene1 As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmdSchiene2 As New Galnelio.Controls.ComboBox
+    Friend WithEvents cmdSchienenlaenge As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
