@@ -56,7 +56,7 @@ Partial Public Class GestellsystemArt
             reader.ReadEndElement()
         Catch ex As Exception
             ' Errors are logged and swallowed; fields already read keep their new values.
-            System.Console.WriteLine(My.Resources.AUSNAHMEAUFGETREFFEN & ex.Message & My.Resources.STACKTRACE & ex.StackTrace)
+            System.Console.WriteLine(My.Resources.AUSNAHMEAUFGETREFFEN & ex.Message & My.Resources.Resources.STACKTRACE & ex.StackTrace)
         End Try
     End Sub
 
@@ -108,7 +108,7 @@ Partial Public Class GestellsystemArt
             newArtikelGroup.m_TextKey = Me.m_TextKey
             Copy = newArtikelGroup
         Catch ex As Exception
-            System.Console.WriteLine(My.Resources.AUSNAHMEAUFGETREFFEN & ex.Message & My.Resources.STACKTRACE & ex.StackTrace)
+            System.Console.WriteLine(My.Resources.AUSNAHMEAUFGETREFFEN & ex.Message & My.Resources.Resources.STACKTRACE & ex.StackTrace)
             Copy = Nothing
         End Try
     End Function

@@ -7,6 +7,8 @@ Namespace LANNELIA.Artikel
       Inherits Galnelio.Artikel.Artikel
 
 
+      ''' <summary>Name des XML-Elements, unter dem ein Artikel dieser Klasse verschachtelt steht (der Klassenname).</summary>
+      Public Const ClassName As String = "Unterkonstruktion"
       Public Const c_ARTNR_ProfilverbinderP1 As String = "GPV-02-0003-15"
       Public Const c_ARTNR_ProfilverbinderP2 As String = "GPV-02-0003-17"
       Public Const c_ARTNR_ProfilverbinderP3 As String = "GPV-02-0003-19"

@@ -6,7 +6,7 @@ Namespace welvinex.Typ
     ''' <summary>
     ''' Art der Zulässigkeit eines Befestigungssystems
     ''' </summary>
-    <Diagnostics.DebuggerDisplay("{" + NameOf(TextKey) + "}")>
+    <Diagnostics.DebuggerDisplay("{" + NameOf(Befestigungsart.TextKey) + "}")>
     Partial Public Class Befestigungsart
         Implements IXmlSerializable
 
