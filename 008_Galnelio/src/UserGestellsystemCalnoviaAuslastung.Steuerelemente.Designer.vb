@@ -109,4 +109,11 @@ Partial Class UserGestellsystemCalnoviaAuslastung
     End Sub
     Friend WithEvents pbBefestigungsmittel As New Galnelio.Controls.PictureBox
     Friend WithEvents pbBefestigungsmittelGross As New Galnelio.Controls.PictureBox
+    Friend WithEvents listViewHaken As New Galnelio.Controls.ListView
+    Friend WithEvents listViewProfil As New Galnelio.Controls.ListView
+    Friend WithEvents listViewSchienen As New Galnelio.Controls.ListView
+    Friend WithEvents listViewVerlaufSchienen As New Galnelio.Controls.ListView
+    Friend WithEvents listviewAuslastungSchieneGt As New Galnelio.Controls.ListView
+    Friend WithEvents listviewAuslastungSchieneMt As New Galnelio.Controls.ListView
+    Friend WithEvents tabPageAuslastung As New System.Windows.Forms.TabPage
 End Class

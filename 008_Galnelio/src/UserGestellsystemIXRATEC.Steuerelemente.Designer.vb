@@ -43,4 +43,5 @@ Partial Class UserGestellsystemIXRATEC
     Friend WithEvents txtAuswahlKlemmeGeklemmt As New Galnelio.Controls.TextBox
     Friend WithEvents ugbAufstaenderung As New Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents ugbReduzierung As New Galnelio.Controls.GroupBoxLanguage
+    Friend WithEvents CheckBox_Flachdachmontage As New Galnelio.Controls.CheckBoxLanguage
 End Class

@@ -80,4 +80,5 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents tSchienenlaenge As New Galnelio.Controls.TextBox
     Friend WithEvents tStuetzenabstand As New Galnelio.Controls.TextBox
     Friend WithEvents tStuetzenhoehe As New Galnelio.Controls.TextBox
+    Friend WithEvents CheckBoxZusatzprofil As New Galnelio.Controls.CheckBoxLanguage
 End Class

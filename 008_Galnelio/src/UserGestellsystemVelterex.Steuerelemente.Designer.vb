@@ -78,4 +78,11 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents txtMass11 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtMass12 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtMass13 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents udTopographieAbstandX As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udTopographieHoehe As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udTopographieHoeheZ As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udTopographieLaengeLd As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udTopographieLaengeLu As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udVorderkante As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents udZweiterKreuzstabAbstandVorneLinks As New System.Windows.Forms.NumericUpDown
 End Class

@@ -75,5 +75,10 @@ Partial Class UserGestellsystemAuslastung
     Friend WithEvents txtKlemme As New Galnelio.Controls.TextBox
     Friend WithEvents cbSchieneOben As New Galnelio.Controls.ComboBox
     Friend WithEvents cbSchieneUnten As New Galnelio.Controls.ComboBox
+    Friend WithEvents ListBoxHolzschrauben As New System.Windows.Forms.ListBox
+    Friend WithEvents ListBoxKlemmen As New System.Windows.Forms.ListBox
+    Friend WithEvents ListBoxSchienen As New System.Windows.Forms.ListBox
+    Friend WithEvents listViewGrundTraegerHalterPosition As New Galnelio.Controls.ListView
+    Friend WithEvents listViewSchienenHalterPosition As New Galnelio.Controls.ListView
 End Class
 End Namespace
