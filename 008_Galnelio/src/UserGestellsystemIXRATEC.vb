@@ -5,6 +5,11 @@ Partial Public Class UserGestellsystemIXRATEC
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
 
+    ''' <summary>Ob die gewählte Gestellsystemart aufgeständert ist (Ost-West oder Süd), wie GestellsystemAufGUISchreiben es setzt.</summary>
+    Public Property AufstaenderungAktiv As Boolean
+    ''' <summary>Mindestabstand der aufgeständerten Gestellsystemart, wie GestellsystemAufGUISchreiben ihn setzt.</summary>
+    Public Property Mindestabstand As Integer
+
 #Region "Übergabe an GUI"
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
         Dim dd As PVscout.Dachzeichnung.DatenDachzeichnung = CType(getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
@@ -29,16 +34,16 @@ Partial Public Class UserGestellsystemIXRATEC
             aufgestaendert = False
             .initGestellsystemTyp(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
 
-            If gestellsystem.IstRelay Then
+            If gestellsystem.istEinlagig Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
             ElseIf gestellsystem.IstReduce Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ
             ElseIf gestellsystem.IstReduceStick Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
-            ElseIf gestellsystem.IstRejectBA Then
+            ElseIf gestellsystem.istAufstaenderung Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG
                 aufgestaendert = True
-            ElseIf gestellsystem.IstRelight Then
+            ElseIf gestellsystem.istAufstaenderungOstWest Then
                 .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST
                 aufgestaendert = True
             Else
@@ -46,7 +51,7 @@ Partial Public Class UserGestellsystemIXRATEC
             End If
 
             ' RejectBA racks are raised, but their raising group stays hidden.
-            If gestellsystem.IstRejectBA Then
+            If gestellsystem.istAufstaenderung Then
                 .ugbAufstaenderung.Visible = False
             End If
 
