@@ -25,8 +25,8 @@ Partial Public Class UserGestellsystemObrotor
                 ' 2350. If the result lies outside the control's Minimum and Maximum,
                 ' NumericUpDown throws and the catch applies the fallback.
                 NumReihenabstand.Value = 0D
-                c = CType(getGestellsystem(True), PVscout.BaseGestellsystem.Obrotor)
-                NumReihenabstand.Value = CDec(c.Reihenabstand * 1000.0)
+                c = CType(Me.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.Obrotor)
+                NumReihenabstand.Value = CDec(c.ReihenTeilung * 1000.0)
             Catch ex As Exception
                 ' Any failure falls back to 2000 mm, including a failed cast, a missing rack
                 ' system or an out-of-range value.

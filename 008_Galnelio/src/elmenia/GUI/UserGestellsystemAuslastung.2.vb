@@ -44,13 +44,13 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' The first matching flag wins. The trapezoid type is tested by class only after all three
         ' flags are false.
-        If myElmenia.IstAufstaenderungSued Then
+        If myElmenia.istAufstaenderung Then
             Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_AUFSTAENDERUNG_SUED
         ElseIf myElmenia.IstEinlagig Then
             Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG
         ElseIf myElmenia.IstZweilagig Then
             Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG
-        ElseIf myElmenia.Gestellsystem IsNot Nothing AndAlso TypeOf myElmenia.Gestellsystem Is PVscout.Gestellsystem.elmenia.EinlagigTrapez Then
+        ElseIf myElmenia.IGestellsystem IsNot Nothing AndAlso TypeOf myElmenia.IGestellsystem Is PVscout.Gestellsystem.elmenia.EinlagigTrapez Then
             Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG_TRAPEZ
         Else
             Me.cbGestellsystem.SelectedIndex = 0
@@ -70,15 +70,15 @@ Partial Public Class UserGestellsystemAuslastung
             Me.fuelleSchienenAuswahl(Me.cbSchieneOben, myElmenia.Schienensystem)
         End If
 
-        Me.schreibeWerteSchienen(myElmenia.Schienensystem, myElmenia.Schienentyp, myElmenia.SchienentypGt)
+        Me.schreibeWerteSchienen(myElmenia.Schienensystem, myElmenia.Modultraeger, myElmenia.Grundtraeger)
         Me.setzeModul(CType(Me.ParentForm, FrmGestellsystem).PVModul, myElmenia.Schienensystem)
 
-        If myElmenia.Hakentyp IsNot Nothing Then
+        If myElmenia.Dachhaken IsNot Nothing Then
             If Me.cbHakentyp.Items.Count > 0 Then
                 For i_Reihe = 0 To Me.cbHakentyp.Items.Count - 1
                     ' If no entry matches, the selection stays as it was, and the block below
                     ' still falls back to the first entry.
-                    If Me.cbHakentyp.Items(i_Reihe) = myElmenia.Hakentyp Then
+                    If Me.cbHakentyp.Items(i_Reihe) = myElmenia.Dachhaken Then
                         Me.cbHakentyp.SelectedIndex = i_Reihe
                         Exit For
                     End If
@@ -127,11 +127,11 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' A stored screw enables chkSchraube. Without one, the box is disabled and the list falls
         ' back to the STANDARDSCHRAUBE article, then to the first entry.
-        If myElmenia.Schraube IsNot Nothing Then
+        If myElmenia.Holzschraube IsNot Nothing Then
             Me.chkSchraube.Enabled = True
             If Me.cbSchraube.Items.Count > 0 Then
                 For i_Reihe_Haken = 0 To Me.cbSchraube.Items.Count - 1
-                    If CType(Me.cbSchraube.Items(i_Reihe_Haken), Artikel.Artikel).Equals(myElmenia.Schraube) Then
+                    If CType(Me.cbSchraube.Items(i_Reihe_Haken), Artikel.Artikel).Equals(myElmenia.Holzschraube) Then
                         Me.cbSchraube.SelectedIndex = i_Reihe_Haken
                         Exit For
                     End If
