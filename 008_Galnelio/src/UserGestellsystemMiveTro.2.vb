@@ -110,8 +110,8 @@ Partial Public Class UserGestellsystemMiveTro
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
         ' Both profiles are looked up with the same "schienentyp.Standard" key, so both result
         ' labels always show the same Bezeichnung, whichever hook is chosen.
-        Dim grundprofil As MiveTro.Typ.Schienentyp = MiveTro.Typ.Schienentyp.GetSchienentyp("schienentyp.Standard")
-        Dim traegerschiene As MiveTro.Typ.Schienentyp = MiveTro.Typ.Schienentyp.GetSchienentyp("schienentyp.Standard")
+        Dim grundprofil As MiveTro.Typ.Schienentyp = ModDatenbankMiveTro.getDatabase_MiveTroSchienentyp("schienentyp.Standard")
+        Dim traegerschiene As MiveTro.Typ.Schienentyp = ModDatenbankMiveTro.getDatabase_MiveTroSchienentyp("schienentyp.Standard")
 
         ' The texts are set before the selection check, so they are filled even when no hook is
         ' selected.

@@ -100,11 +100,11 @@ Partial Public Class UserGestellsystemObrotor
             ' A flat roof lists building protection. Any other roof lists trapezoid fastening
             ' elements in the same combo.
             If CType(ParentForm, FrmGestellsystem).Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
-                For Each b As Obrotor.Typ.Bautenschutz In Obrotor.Typ.Bautenschutz.GetListe()
+                For Each b As Obrotor.Typ.Bautenschutz In Obrotor.Typ.Bautenschutz.getBautenschutze()
                     ComboBautenschutz.Items.Add(b)
                 Next
             Else
-                For Each c As Obrotor.Typ.BefestigungselementBfmTrapez In Obrotor.Typ.BefestigungselementBfmTrapez.GetListe()
+                For Each c As Obrotor.Typ.BefestigungselementBfmTrapez In Obrotor.Typ.BefestigungselementBfmTrapez.getBefestigungselementBfmTrapeze()
                     ComboBautenschutz.Items.Add(c)
                 Next
             End If
@@ -119,7 +119,7 @@ Partial Public Class UserGestellsystemObrotor
     Private Sub initSteinGroessen()
         ComboAnzahlSteinGroessen.Items.Clear()
 
-        For Each steingroesse As Obrotor.Typ.AnzahlSteinGroessen In Obrotor.Typ.AnzahlSteinGroessen.GetListe()
+        For Each steingroesse As Obrotor.Typ.AnzahlSteinGroessen In Obrotor.Typ.AnzahlSteinGroessen.getAnzahlSteinGroessene()
             ComboAnzahlSteinGroessen.Items.Add(steingroesse)
         Next
 

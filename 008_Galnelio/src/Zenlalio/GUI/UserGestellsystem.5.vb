@@ -17,7 +17,7 @@ Partial Class UserGestellsystem
 
         Me.comboKlemmTyp.Items.Clear()
 
-        For Each l_Klemmsystem As Typ.Klemmsystem In p_Schienentyp.GetKlemmarten()
+        For Each l_Klemmsystem As Typ.Klemmsystem In Typ.Klemmsystem.getKlemmsysteme(p_Schienentyp)
 
             Me.comboKlemmTyp.Items.Add(l_Klemmsystem)
 

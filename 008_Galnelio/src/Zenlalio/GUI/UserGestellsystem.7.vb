@@ -160,11 +160,11 @@ Namespace Zenlalio.GUI
             Dim bitmap As Bitmap = Nothing
 
             ' The first matching rail type wins. Any other type hides the picture box.
-            If p_Schienentyp.Equals(Zenlalio.Typ.Schienentyp.getSchienentyp("")) Then
+            If p_Schienentyp.Equals(ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp("")) Then
                 bitmap = My.Resources.S07x041
-            ElseIf p_Schienentyp.Equals(Zenlalio.Typ.Schienentyp.getSchienentyp("")) Then
+            ElseIf p_Schienentyp.Equals(ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp("")) Then
                 bitmap = My.Resources.MVG_JUNIOR_1
-            ElseIf p_Schienentyp.Equals(Zenlalio.Typ.Schienentyp.getSchienentyp("")) Then
+            ElseIf p_Schienentyp.Equals(ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp("")) Then
                 bitmap = My.Resources.S10x101
             End If
 
