@@ -49,9 +49,9 @@ Partial Public Class UserGestellsystemObrotor
         EindeckungAktualisieren()
         SichtbarkeitSetzen()
 
-        If TypeOf gestell.Unterkonstruktion Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
+        If TypeOf gestell.IGestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then
 
-            If TypeOf gestell.Unterkonstruktion Is PVscout.Gestellsystem.Obrotor.Trapez Then
+            If TypeOf gestell.IGestellsystem Is PVscout.Gestellsystem.Obrotor.Trapez Then
 
                 AuswahlAktualisieren()
 
@@ -91,7 +91,7 @@ Partial Public Class UserGestellsystemObrotor
 
                 ' Only exactly 15 selects the second entry, and only if that entry exists. Any
                 ' other angle selects the first.
-                If gestell.Aufstellwinkel = 15D Then
+                If gestell.Aufstaenderungswinkel_Grad = 15D Then
                     If cbxAufstellwinkel.Items.Count > 1 Then
                         cbxAufstellwinkel.SelectedIndex = 1
                     End If

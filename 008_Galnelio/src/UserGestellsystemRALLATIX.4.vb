@@ -102,7 +102,7 @@ Partial Class UserGestellsystemRALLATIX
                 ' A missing resource name makes the stream Nothing and the Bitmap constructor
                 ' throw. The catch then hides the picture and description so no stale clamp image
                 ' stays on screen.
-                pbKlemme.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(p_klemmTyp.getBilddateiname))
+                pbKlemme.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(p_klemmTyp.NameResourceStreamIcon))
                 pbKlemme.Visible = True
                 labKlemmeBeschreibung.Visible = True
                 labKlemmeBeschreibung.Text = CStr(p_klemmTyp.Beschreibung)
@@ -127,7 +127,7 @@ Partial Class UserGestellsystemRALLATIX
 
                 ' This only swaps the image. Whether it is visible is decided by
                 ' setTextUndVisibleTrägerProfil.
-                pbTraegerSchiene.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(CType(comboTraegerProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp).getBilddateiname))
+                pbTraegerSchiene.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(CType(comboTraegerProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp).NameResourceStreamIcon))
             End If
         Catch ex As Exception
             addToLog("Fehler in comboTraegerProfilArt_SelectedIndexChanged: " & ex.Message & "; " & ex.StackTrace)
@@ -146,7 +146,7 @@ Partial Class UserGestellsystemRALLATIX
             If TypeOf comboGrundProfilArt.SelectedItem Is RALLATIX.Typ.Schienentyp Then
                 ' This only swaps the image. Whether it is visible is decided by
                 ' setVisibleGrundProfil.
-                pbGrundSchiene.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(CType(comboGrundProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp).getBilddateiname))
+                pbGrundSchiene.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(CType(comboGrundProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp).NameResourceStreamIcon))
             End If
         Catch ex As Exception
             addToLog("Fehler in comboGrundProfilArt_SelectedIndexChanged: " & ex.Message & "; " & ex.StackTrace)
