@@ -29,7 +29,7 @@ Partial Public Class UserGestellsystemCalnovia
         ' of the cases below.
         Dim befestigungsmittelart As Calnovia.Typ.Befestigungsmittel = Calnovia.Typ.Befestigungsmittel.ZIEGEL
         If DatenGestellsystem IsNot Nothing Then
-            Dim eindeckung As Galnelio.Typ.Dacheindeckung = CType(ModPVscout.AktiveDachzeichnung.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
+            Dim eindeckung As Galnelio.Typ.Dacheindeckung = CType(ModPVscout.getAktiveDachzeichnung().Dacheindeckung, Galnelio.Typ.Dacheindeckung)
 
             Select Case eindeckung
                 Case Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ
@@ -150,7 +150,7 @@ Partial Public Class UserGestellsystemCalnovia
 
             ComboTraegerProfilArt.Rows.Clear()
 
-            Dim zeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.AktiveDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+            Dim zeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.getAktiveDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
             Dim moeglicheRailtyp As List(Of Calnovia.Artikel.Schiene) = ModDatenbankCalnovia.getDatabaseSchieneCalnovia()
             ' Leaving here leaves the combo empty, because its rows were already cleared.
