@@ -177,7 +177,7 @@ Partial Public Class UserGestellsystemIXRATEC
         End If
 
         Dim l_Liste As New List(Of IXRATEC.Artikel.Haken)
-        For Each l_Haken In IXRATEC.ModDatenbankIXRATEC.getDatabaseHakenIXRATEC()
+        For Each l_Haken In ModDatenbankIXRATEC.getDatabaseHakenIXRATEC()
             Dim l_DacheindeckungPasst As Boolean = False
             For Each l_Eindeckung In l_Haken.GeeigneteDacheindeckungstypen
                 If l_DacheindeckungFuerPruefung.Equals(l_Eindeckung) Then

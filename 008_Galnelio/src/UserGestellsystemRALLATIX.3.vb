@@ -111,6 +111,20 @@ Partial Public Class UserGestellsystemRALLATIX
 
     End Sub
 
+    ''' <summary>Der in der Schienenauswahl gewählte Schienentyp, Nothing ohne Auswahl.</summary>
+    Private ReadOnly Property AusgewaehlteSchiene As RALLATIX.Typ.Schienentyp
+        Get
+            Return TryCast(CmbSchiene.SelectedItem, RALLATIX.Typ.Schienentyp)
+        End Get
+    End Property
+
+    ''' <summary>Das in der Basisprofilauswahl gewählte Profil, Nothing ohne Auswahl.</summary>
+    Private ReadOnly Property AusgewaehltesBasisprofil As RALLATIX.Typ.Schienentyp
+        Get
+            Return TryCast(CmbBasisprofil.SelectedItem, RALLATIX.Typ.Schienentyp)
+        End Get
+    End Property
+
     Private Sub initSchienen()
         'Aktuelle Auswahl merken
         Dim aktuelleSchiene As RALLATIX.Typ.Schienentyp = AusgewaehlteSchiene
