@@ -85,4 +85,7 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents udTopographieLaengeLu As New System.Windows.Forms.NumericUpDown
     Friend WithEvents udVorderkante As New System.Windows.Forms.NumericUpDown
     Friend WithEvents udZweiterKreuzstabAbstandVorneLinks As New System.Windows.Forms.NumericUpDown
+    Friend WithEvents m_Eigentransportgewicht As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents m_Klemmung1 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents m_Klemmung2 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class
