@@ -19,10 +19,10 @@ Partial Class UserGestellsystemRALLATIX
             If Not s.Aktiv Then Continue For
             ' Only wood, hex-socket, hex and special screws are listed. Entries that are Nothing
             ' or inactive were skipped above.
-            If Not (s.Typ = Schraube.enumSchraubenTyp.HolzSchraube Or _
-                    s.Typ = Schraube.enumSchraubenTyp.InbusSchraube Or _
-                    s.Typ = Schraube.enumSchraubenTyp.SechskantSchraube Or _
-                    s.Typ = Schraube.enumSchraubenTyp.SpezialSchraube) Then Continue For
+            If Not (s.Schraubentyp = Schraube.enumSchraubenTyp.HolzSchraube Or _
+                    s.Schraubentyp = Schraube.enumSchraubenTyp.InbusSchraube Or _
+                    s.Schraubentyp = Schraube.enumSchraubenTyp.SechskantSchraube Or _
+                    s.Schraubentyp = Schraube.enumSchraubenTyp.SpezialSchraube) Then Continue For
 
             comboHolzschrauben.Items.Add(s)
         Next

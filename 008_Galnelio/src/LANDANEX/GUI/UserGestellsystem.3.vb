@@ -278,7 +278,7 @@ Namespace LANDANEX.GUI
 
                 If schraube IsNot Nothing Then
                     If schraube.ArtikelIstVerfuegbar Then
-                        If schraube.Typ = LANDANEX.Artikel.Schraube.EnumSchraubenTyp.HolzSchraubeFuerBefestiger Then
+                        If schraube.Schraubentyp = LANDANEX.Artikel.Schraube.EnumSchraubenTyp.HolzSchraubeFuerBefestiger Then
                             Me.GrundtraegerComboBox.Items.Add(schraube)
                         End If
                     End If
