@@ -64,8 +64,8 @@ Partial Public Class UserGestellsystemCalnovia
         For Each holzschraube As Calnovia.Artikel.Schraube In holzschrauben
             ' Only active wood screws are listed, and null entries are skipped.
             If holzschraube IsNot Nothing AndAlso
-               holzschraube.getSchraubentyp = Calnovia.Artikel.Schraube.enumSchraubenTyp.HolzSchraube AndAlso
-               holzschraube.isAktiv Then
+               holzschraube.Schraubentyp = Calnovia.Artikel.Schraube.enumSchraubenTyp.HolzSchraube AndAlso
+               holzschraube.Aktiv Then
                 lblHolzschrauben.Items.Add(holzschraube)
             End If
         Next

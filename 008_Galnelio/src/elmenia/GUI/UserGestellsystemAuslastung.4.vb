@@ -107,7 +107,7 @@ Partial Public Class UserGestellsystemAuslastung
         Dim schrauben As List(Of Artikel.Schraube) = ModDatenbankElmenia.getDatabaseSchraubenelmenia()
         For Each schraube As Artikel.Schraube In schrauben
             ' Null entries, other screw types and unavailable screws are left out.
-            If schraube IsNot Nothing AndAlso schraube.TypSchraube = Artikel.Schraube.enumSchraubenTyp.HolzSchraube AndAlso schraube.Verfuegbar Then
+            If schraube IsNot Nothing AndAlso schraube.Schraubentyp = Artikel.Schraube.enumSchraubenTyp.HolzSchraube AndAlso schraube.Verfuegbar Then
                 ListBoxHolzschrauben.Items.Add(schraube)
             End If
         Next
