@@ -7,6 +7,7 @@ Namespace Renvotro.Gestellsystem.Ballastberechnung
         ErsteUndZweiteNordreihe
         ErsteUndZweiteRandreihe
         InnereReihen
+        InnereRandreihen
     End Enum
 
 End Namespace
