@@ -96,7 +96,7 @@ Partial Public Class UserGestellsystemVelterex
 
         ' Spacing below 0.75 disables the inner panel choice, while exactly 0.75 keeps it enabled.
         ' Either way the first number stays selected.
-        If CDbl(getDachzeichnungsdaten().Sparrenabstand) < 0.75 Then
+        If CDbl(ModPVscout.getAktuellesDach().Sparrenabstand) < 0.75 Then
             Me.ucInnerePanels.Enabled = False
         Else
             Me.ucInnerePanels.Enabled = True
@@ -121,7 +121,7 @@ Partial Public Class UserGestellsystemVelterex
 
         ' Trapezoidal sheet roofs draw their hooks from the trapezoid query, and all other
         ' coverings from the general one.
-        If getDachzeichnungsdaten().istTrapezblech Then
+        If ModPVscout.getAktuellesDach().istTrapezblech Then
             For Each haki As Galnelio.Artikel.Haken In ModDatenbankVelterex.getDatabaseHakenVelterexTrapez(material, False)
                 Me.Dachpfannen.Items.Add(haki)
             Next
@@ -132,9 +132,9 @@ Partial Public Class UserGestellsystemVelterex
         End If
 
         artikelnummer = ""
-        If getDachzeichnungsdaten().Dacheindeckung = Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ Then
+        If ModPVscout.getAktuellesDach().Dacheindeckung = Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ Then
             artikelnummer = ""
-        ElseIf getDachzeichnungsdaten().Dacheindeckung = Galnelio.Typ.Dacheindeckung.SCHIEFER Then
+        ElseIf ModPVscout.getAktuellesDach().Dacheindeckung = Galnelio.Typ.Dacheindeckung.SCHIEFER Then
             artikelnummer = ""
         End If
 
@@ -161,8 +161,8 @@ Partial Public Class UserGestellsystemVelterex
 
         Me.Dacheindeckung.Items.Clear()
         dzd = Nothing
-        If TypeOf getDachzeichnungsdaten() Is PVscout.Dachzeichnung.DatenDachzeichnung Then
-            dzd = CType(getDachzeichnungsdaten(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        If TypeOf ModPVscout.getAktuellesDach() Is PVscout.Dachzeichnung.DatenDachzeichnung Then
+            dzd = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         End If
 
         For Each adSDA As Galnelio.Artikel.Artikel In ModDatenbankVelterex.getDatabaseDichtungVelterex(dzd.Dacheindeckung)

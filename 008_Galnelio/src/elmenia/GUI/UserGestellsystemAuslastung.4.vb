@@ -116,8 +116,8 @@ Partial Public Class UserGestellsystemAuslastung
     Private Sub initLvBfmColumns()
 
         ListViewBfms.Columns.Clear()
-        ListViewBfms.Columns.Add(Localisation.getText(10014), 400)
-        ListViewBfms.Columns.Add(Localisation.getText(10021), 75)
+        ListViewBfms.Columns.Add(Galnelio.Sprache.Language.getText(10014), 400)
+        ListViewBfms.Columns.Add(Galnelio.Sprache.Language.getText(10021), 75)
 
     End Sub
 
@@ -136,13 +136,13 @@ Partial Public Class UserGestellsystemAuslastung
             ' NwP49 hooks put one suffix on rails and the other on traverses; every other hook
             ' gets them the other way round.
             If isHaken_NwP49(CType(ListViewBfms.Items(0).Tag, Artikel.Haken)) AndAlso p_lv.Name = ListViewSchienen.Name Then
-                strSpannung = Localisation.getText(281234)
+                strSpannung = Galnelio.Sprache.Language.getText(281234)
             ElseIf isHaken_NwP49(CType(ListViewBfms.Items(0).Tag, Artikel.Haken)) AndAlso p_lv.Name = ListViewTravers.Name Then
-                strSpannung = Localisation.getText(281340)
+                strSpannung = Galnelio.Sprache.Language.getText(281340)
             ElseIf Not isHaken_NwP49(CType(ListViewBfms.Items(0).Tag, Artikel.Haken)) AndAlso p_lv.Name = ListViewSchienen.Name Then
-                strSpannung = Localisation.getText(281340)
+                strSpannung = Galnelio.Sprache.Language.getText(281340)
             ElseIf Not isHaken_NwP49(CType(ListViewBfms.Items(0).Tag, Artikel.Haken)) AndAlso p_lv.Name = ListViewTravers.Name Then
-                strSpannung = Localisation.getText(281234)
+                strSpannung = Galnelio.Sprache.Language.getText(281234)
             End If
 
         End If
@@ -150,12 +150,12 @@ Partial Public Class UserGestellsystemAuslastung
         Dim ColumnHeader10 As Galnelio.Controls.ColumnHeader = Nothing
 
         If p_lv.Name = ListViewTravers.Name Then
-            p_lv.Columns.Add(Localisation.getText(10132) & strSpannung, 185)
+            p_lv.Columns.Add(Galnelio.Sprache.Language.getText(10132) & strSpannung, 185)
         Else
-            p_lv.Columns.Add(Localisation.getText(281538) & strSpannung, 185)
+            p_lv.Columns.Add(Galnelio.Sprache.Language.getText(281538) & strSpannung, 185)
         End If
 
-        p_lv.Columns.Add(Localisation.getText(10035), 75)
+        p_lv.Columns.Add(Galnelio.Sprache.Language.getText(10035), 75)
 
     End Sub
 
