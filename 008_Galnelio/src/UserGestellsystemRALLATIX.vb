@@ -249,9 +249,9 @@ Partial Class UserGestellsystemRALLATIX
         Me.nudNeigung.Increment = New Decimal(New Integer() {5, 0, 0, 0})
         Me.nudNeigung.Location = New System.Drawing.Point(582, 128)
         Me.nudNeigung.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
-        Me.nudNeigung.MaximumValue = New Decimal(New Integer() {45, 0, 0, 0})
+        Me.nudNeigung.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
         Me.nudNeigung.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
-        Me.nudNeigung.MinimumValue = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.nudNeigung.MinimumReal = New Decimal(New Integer() {10, 0, 0, 0})
         Me.nudNeigung.Name = "nudNeigung"
         Me.nudNeigung.Size = New System.Drawing.Size(41, 21)
         Me.nudNeigung.TabIndex = 17
