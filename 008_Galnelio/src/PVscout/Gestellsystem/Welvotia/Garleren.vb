@@ -21,6 +21,8 @@ Namespace PVscout.Gestellsystem.Welvotia
     Public Class Garleren
         Implements IEindimensionalesGestellsystem
 
+        ' Key of the collected sheet-metal article numbers; holds its own name.
+        Private Const WELVOTIA_ARTIKELNUMMER_BLECHE_SAMMEL_ARTIKELNUMMER As String = "WELVOTIA_ARTIKELNUMMER_BLECHE_SAMMEL_ARTIKELNUMMER"
 
         Private m_Modul As PVModul
         Private m_Winddruck_kN_pro_m2 As Decimal
