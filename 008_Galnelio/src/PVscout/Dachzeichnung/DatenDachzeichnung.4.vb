@@ -257,7 +257,7 @@ Namespace PVscout.Dachzeichnung
             Return False
         End Function
 
-        Public Function istFlachDach(ByVal art As Dachart)
+        Public Function istFlachDach(ByVal art As Dachart) As Boolean
             If art = Dachart.FLACHDACH Then
                 Return True
             End If
