@@ -16,7 +16,7 @@ Partial Public Class Calnovia
     ''' with middle 120, edge 90 and corner 60, a last hook in the edge zone and this hook in the
     ''' middle give 90.
     ''' </summary>
-    Private Function berechneMaxSpannweite_cm(ByVal p_Haken As RafterPoint, ByVal p_LetzterGesetzterHaken As RafterPoint, ByVal p_NaechsterHaken As RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete, ByVal p_UeberbrueckweiteMitte_cm As Double, ByVal p_UeberbrueckweiteRand_cm As Double, ByVal p_UeberbrueckweiteEck_cm As Double) As Decimal
+    Private Function berechneMaxSpannweite_cm(ByVal p_Haken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal p_LetzterGesetzterHaken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal p_NaechsterHaken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete, ByVal p_UeberbrueckweiteMitte_cm As Double, ByVal p_UeberbrueckweiteRand_cm As Double, ByVal p_UeberbrueckweiteEck_cm As Double) As Decimal
         Dim spannweiteLetzterHaken As Double = p_UeberbrueckweiteMitte_cm
         ' Corner is tested before edge, so a point that lies in both counts as corner.
         If istImEckbereich(p_LetzterGesetzterHaken, zoneEinteilung, p_Roof) Then
@@ -55,7 +55,7 @@ Partial Public Class Calnovia
         Return CDec(Math.Min(spannweite, spannweiteNaechsterHaken))
     End Function
 
-    Private Function istImRandbereich(ByVal p_Haken As RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete) As Boolean
+    Private Function istImRandbereich(ByVal p_Haken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete) As Boolean
         ' Hook positions are in cm and the zone check takes mm, hence the factor 10. For example,
         ' 12.5 cm becomes 125 mm.
         Dim punkt As New PointF(p_Haken.positionInCM.X * 10.0F, p_Haken.positionInCM.Y * 10.0F)
@@ -65,7 +65,7 @@ Partial Public Class Calnovia
         Return False
     End Function
 
-    Private Function istImEckbereich(ByVal p_Haken As RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete) As Boolean
+    Private Function istImEckbereich(ByVal p_Haken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete) As Boolean
         Dim punkt As New PointF(p_Haken.positionInCM.X * 10.0F, p_Haken.positionInCM.Y * 10.0F)
         If zoneEinteilung.istImEckbereich(p_Roof.Dachflaeche.BreiteUnten_mm, p_Roof.Dachflaeche.BreiteOben_mm, p_Roof.Dachflaeche.Hoehe_mm, p_Roof.Dachflaeche.Versatz_mm, punkt) Then
             Return True
@@ -145,20 +145,20 @@ Partial Public Class Calnovia
             Return 0
         End If
 
-        For Each element As Item In p_DatenDachzeichnung.ListeModulfelder
+        For Each element As Galnelio.Dachzeichnung.Data.Item In p_DatenDachzeichnung.ListeModulfelder
             ' Only module fields are counted, and other items in the list are skipped.
-            If TypeOf element Is Modulfield Then
-                Dim modulfeld As Modulfield = CType(element, Modulfield)
+            If TypeOf element Is Galnelio.Dachzeichnung.Data.Modulfield Then
+                Dim modulfeld As Galnelio.Dachzeichnung.Data.Modulfield = CType(element, Galnelio.Dachzeichnung.Data.Modulfield)
 
                 Dim anzahlGrundschienen As Integer = 0
-                For Each grundschiene As Rail In p_DatenDachzeichnung.getGrundTraegerSchienen()
+                For Each grundschiene As Galnelio.Dachzeichnung.Data.Rail In p_DatenDachzeichnung.getGrundTraegerSchienen()
                     If grundschiene.ModulfeldIDList.Contains(modulfeld.ID) Then
                         anzahlGrundschienen += 1
                     End If
                 Next
 
                 Dim anzahlModulschienen As Integer = 0
-                For Each modulschiene As Rail In p_DatenDachzeichnung.getModulTraegerSchienen()
+                For Each modulschiene As Galnelio.Dachzeichnung.Data.Rail In p_DatenDachzeichnung.getModulTraegerSchienen()
                     If modulschiene.ModulfeldIDList.Contains(modulfeld.ID) Then
                         anzahlModulschienen += 1
                     End If

@@ -18,8 +18,8 @@ Partial Public Class RallaTix
     ''' next hook, each taking the span of its own wind zone. Example: middle 120, edge 90, corner
     ''' 60 cm; last hook in edge, hook in middle, next hook in corner gives 60.
     ''' </summary>
-    Private Function berechneMaxSpannweite_cm(ByVal p_Haken As RafterPoint, ByVal p_LetzterGesetzterHaken As RafterPoint,
-                                              ByVal p_NaechsterHaken As RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete,
+    Private Function berechneMaxSpannweite_cm(ByVal p_Haken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal p_LetzterGesetzterHaken As Galnelio.Dachzeichnung.Controls.RafterPoint,
+                                              ByVal p_NaechsterHaken As Galnelio.Dachzeichnung.Controls.RafterPoint, ByVal zoneEinteilung As ZoneEinteilung, ByVal p_Roof As UserRoofComplete,
                                               ByVal p_UeberbrueckweiteMitte_cm As Double, ByVal p_UeberbrueckweiteRand_cm As Double,
                                               ByVal p_UeberbrueckweiteEck_cm As Double) As Decimal
 
@@ -115,7 +115,7 @@ Partial Public Class RallaTix
     ''' <summary>
     ''' Breite des PV-Moduls horizontal
     ''' </summary>
-    Private Function calcPVModulBreiteHorizontal_mm(p_PVModul As PVModul, p_PVModuleHochkant As Boolean) As Decimal
+    Private Function calcPVModulBreiteHorizontal_mm(p_PVModul As Galnelio.Artikel.PVModul, p_PVModuleHochkant As Boolean) As Decimal
         ' An upright module has its length lying horizontally, so Laenge_mm is returned instead of
         ' Breite_mm.
         If p_PVModuleHochkant = True Then
@@ -176,8 +176,8 @@ Partial Public Class RallaTix
         'Zählt die Anzahl der Kreuzungen
         For Each item In p_DatenDachzeichnung.ListeModulfelder
             ' Only Modulfield entries add crossings; other items in the list are skipped.
-            If TypeOf item Is Modulfield Then
-                Dim field As Modulfield = DirectCast(item, Modulfield)
+            If TypeOf item Is Galnelio.Dachzeichnung.Data.Modulfield Then
+                Dim field As Galnelio.Dachzeichnung.Data.Modulfield = DirectCast(item, Galnelio.Dachzeichnung.Data.Modulfield)
                 Dim pAnzahlGrundTraeger As Integer = 0
                 For Each shape In p_DatenDachzeichnung.getGrundTraegerSchienen
                     If shape.ModulfeldIDList.Contains(field.ID) Then
