@@ -53,6 +53,42 @@ Namespace PVscout.Dachzeichnung
             MyBase.New()
         End Sub
 
+        ''' <summary>
+        ''' Kopie eines Dachs: die Basis kopiert die Zeichnung über ihr XML; die Daten dieser Klasse werden
+        ''' übernommen wie im Konstruktor mit den Dachdaten (das Gestellsystem übergeben, die AluGrid-Modulfelder
+        ''' als Clone), die Listen als neue Listen.
+        ''' </summary>
+        Public Sub New(ByVal p_Dach As DatenDachzeichnung)
+            MyBase.New(p_Dach)
+            Me.m_WarInUserDachzeichnung = p_Dach.m_WarInUserDachzeichnung
+            Me.m_DachAbmessung_a_mm = p_Dach.m_DachAbmessung_a_mm
+            Me.m_DachAbmessung_b_mm = p_Dach.m_DachAbmessung_b_mm
+            Me.m_DachAbmessung_c_mm = p_Dach.m_DachAbmessung_c_mm
+            Me.m_DachAbmessung_d_mm = p_Dach.m_DachAbmessung_d_mm
+            Me.m_DachAbmessung_e_mm = p_Dach.m_DachAbmessung_e_mm
+            Me.m_HoeheLattung_mm = p_Dach.m_HoeheLattung_mm
+            Me.m_SonnenEinfallwinkel_grad = p_Dach.m_SonnenEinfallwinkel_grad
+            Me.m_BaseGestellsystem = p_Dach.m_BaseGestellsystem
+            Me.m_Blechdicke_mm = p_Dach.m_Blechdicke_mm
+            Me.m_Stahlqualitaet = p_Dach.m_Stahlqualitaet
+            Me.m_Materialart = p_Dach.m_Materialart
+            If p_Dach.m_ModulfeldInfoAluGrid IsNot Nothing Then
+                Me.m_ModulfeldInfoAluGrid = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)
+                For Each modulfeld As Galnelio.Dachzeichnung.Data.Modulfield In p_Dach.m_ModulfeldInfoAluGrid
+                    Me.m_ModulfeldInfoAluGrid.Add(CType(modulfeld.Clone(), Galnelio.Dachzeichnung.Data.Modulfield))
+                Next
+            End If
+            If p_Dach.m_AbmessungenStatikModulfelder_m IsNot Nothing Then Me.m_AbmessungenStatikModulfelder_m = New List(Of PointF)(p_Dach.m_AbmessungenStatikModulfelder_m)
+            If p_Dach.m_PosVertikalePfeile IsNot Nothing Then Me.m_PosVertikalePfeile = New List(Of Galnelio.Dachzeichnung.Data.Item)(p_Dach.m_PosVertikalePfeile)
+            If p_Dach.m_PosHorizontalePfeile IsNot Nothing Then Me.m_PosHorizontalePfeile = New List(Of Galnelio.Dachzeichnung.Data.Item)(p_Dach.m_PosHorizontalePfeile)
+            Me.m_BlitzschutzVorhanden = p_Dach.m_BlitzschutzVorhanden
+            Me.m_UessTyp2 = p_Dach.m_UessTyp2
+            Me.m_FirstRafterInCM = p_Dach.m_FirstRafterInCM
+            Me.m_RafterAbstandInCM = p_Dach.m_RafterAbstandInCM
+            Me.m_FirstRoofbeamInCM = p_Dach.m_FirstRoofbeamInCM
+            Me.m_PfettenAbstandInCM = p_Dach.m_PfettenAbstandInCM
+        End Sub
+
 #End Region
 
 #Region "Gestellsystem"
