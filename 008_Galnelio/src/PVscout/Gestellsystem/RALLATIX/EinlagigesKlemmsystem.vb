@@ -8,6 +8,9 @@ Namespace PVscout.Gestellsystem.RALLATIX
 		Inherits BasisGestellRallaTix
 		Implements Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem
 
+		' Name of the XML element the fastening type is read from, in the load warning; holds its own name.
+		Private Const gk_XmlElement As String = "gk_XmlElement"
+
 	    Public Sub New()
 	        MyBase.New()
 	    End Sub
