@@ -430,6 +430,11 @@ Namespace PVscout.BaseGestellsystem
             Return r_bill
         End Function
 
+        ''' <summary>Die Neigung des aktuellen Dachs in Grad (wie MiveTro sie beim Erzeugen liest).</summary>
+        Private Function getDachneigungInGrad() As Integer
+            Return PVscout.Dachzeichnung.DatenDachzeichnung.getInstanz().Dachneigung
+        End Function
+
 #End Region 'Methods
 
     End Class
