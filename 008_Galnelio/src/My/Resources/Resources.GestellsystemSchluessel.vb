@@ -5,7 +5,7 @@ Namespace My.Resources
 
     ''' <summary>
     ''' Die Schlüssel, die die Gestellsysteme lesen: XML-Namen der Schienentypen (Lanvotra, Dachzeichnung),
-    ''' Schienentyp- und Artikellisten-Schlüssel (Lanvotra zweilagig). Schlüssel tragen ihren eigenen Namen.
+    ''' Schienentyp- und Artikellisten-Schlüssel (Lanvotra zweilagig), Texte der Ladefehler (Generatoren, Dachdaten). Schlüssel tragen ihren eigenen Namen.
     ''' </summary>
     Partial Friend Module Resources
 
@@ -78,6 +78,18 @@ Namespace My.Resources
         Friend ReadOnly Property PVscout_ArtikelListe_Schrauben_M6x25_Schienenstueck_Ge() As String
             Get
                 Return ResourceManager.GetString("PVscout_ArtikelListe_Schrauben_M6x25_Schienenstueck_Ge", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property LADE_FEHLER_GENERATOREN() As String
+            Get
+                Return ResourceManager.GetString("LADE_FEHLER_GENERATOREN", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property String2() As String
+            Get
+                Return ResourceManager.GetString("String2", resourceCulture)
             End Get
         End Property
 
