@@ -51,6 +51,12 @@ Namespace PVscout.Gestellsystem.Calnovia
 
 
 #Region "Felder"
+    ' Rail type names (Bezeichnung) the clamp choice compares against; each holds its own name.
+    Private Const KLICKTOP_SCHINE As String = "KLICKTOP_SCHINE"
+    Private Const ALU_TOP_INNENKLEMMEN_OHNE_ENDFUSSBODENSCHINE As String = "ALU_TOP_INNENKLEMMEN_OHNE_ENDFUSSBODENSCHINE"
+    Private Const ALU_TOP_INNENKLEMMEN_MIT_ENDFUSSBODENSCHINE As String = "ALU_TOP_INNENKLEMMEN_MIT_ENDFUSSBODENSCHINE"
+    Private Const ALU_TOP_OHNE_TAUWASSERSCHIENEN As String = "ALU_TOP_OHNE_TAUWASSERSCHIENEN"
+    Private Const ALU_TOP_MIT_TAUWASSERSCHIENEN As String = "ALU_TOP_MIT_TAUWASSERSCHIENEN"
     Private m_Stuetze As Global.Calnovia.Artikel.Stuetze
     Private m_Holzschraube As Global.Calnovia.Artikel.Schraube
     Private m_ModulTraegerSchienentyp As Global.Calnovia.Typ.Schienentyp
