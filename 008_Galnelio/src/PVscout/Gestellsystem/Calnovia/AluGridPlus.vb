@@ -4,6 +4,8 @@ Namespace PVscout.Gestellsystem.Calnovia
 ''' </summary>
 Partial Public Class AluGridPlus
     Inherits AluGrid
+    ' Article key of the module-rail fastening bracket; holds its own name.
+    Private Const c_ArtNrBefestigungsklammerModultragprofil As String = "c_ArtNrBefestigungsklammerModultragprofil"
 
     Public Sub New()
         MyBase.New()

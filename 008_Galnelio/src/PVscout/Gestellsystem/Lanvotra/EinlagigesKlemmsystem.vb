@@ -9,6 +9,8 @@ Namespace PVscout.Gestellsystem.Lanvotra
 Partial Public Class EinlagigesKlemmsystem
     Inherits BasisGestellLanvotra
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
+    ' Screw article key for a normal module frame; holds its own name.
+    Private Const Database_Lanvotra_SchraubeModulrahmenNormal As String = "Database_Lanvotra_SchraubeModulrahmenNormal"
     ' The attribute that carries the rail type's assembly-qualified name.
     Private Const System_Klasse As String = "Typ"
 

@@ -22,6 +22,10 @@ Namespace PVscout.Gestellsystem.welvinex
     ''' <remarks></remarks>
     Public MustInherit Class BasisGestellWelvinex
         Implements IGestellsystem, IEquatable(Of Object)
+        ' Article keys of the 3000 mm rail, the cross connector and the brackets; each holds its own name.
+        Private Const cID_SCHIENE_3000 As String = "cID_SCHIENE_3000"
+        Private Const cARTIKEL_KREUZVERBINDER_WELVINEX As String = "cARTIKEL_KREUZVERBINDER_WELVINEX"
+        Private Const cARTIKEL_KLAMMERN_WELVINEX As String = "cARTIKEL_KLAMMERN_WELVINEX"
 
         ''' <summary>
         ''' Leeres Gestellsystem, wie es das Einlesen aus XML anlegt.
