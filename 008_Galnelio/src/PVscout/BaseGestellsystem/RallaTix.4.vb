@@ -286,17 +286,17 @@ Partial Public Class RallaTix
 #End Region
 
     <Obsolete("mal schauen ob mans braucht")> _
-    Private Function getStange4m() As Artikel
+    Private Function getStange4m() As Galnelio.Artikel.Artikel
         Return Nothing
     End Function
 
     <Obsolete("mal schauen ob mans braucht")> _
-    Private Function getStange6m() As Artikel
+    Private Function getStange6m() As Galnelio.Artikel.Artikel
         Return Nothing
     End Function
 
     <Obsolete("mal schauen ob mans braucht")> _
-    Private Function getZuschnitt() As Artikel
+    Private Function getZuschnitt() As Galnelio.Artikel.Artikel
         Return Nothing
     End Function
 
@@ -306,13 +306,13 @@ Partial Public Class RallaTix
     End Function
 
     <Obsolete("mal schauen ob mans braucht")> _
-    Private Function getKunststoffEndkappe() As Artikel
+    Private Function getKunststoffEndkappe() As Galnelio.Artikel.Artikel
         Return Nothing
     End Function
 
 
     <Obsolete("mal schauen ob mans braucht")> _
-    Private Function getM8VierkantmutterEinklickbaustein() As Artikel
+    Private Function getM8VierkantmutterEinklickbaustein() As Galnelio.Artikel.Artikel
         Return Nothing
     End Function
 
