@@ -281,6 +281,13 @@ Namespace PVscout.BaseGestellsystem
 
 #End Region
 
+        ''' <summary>Die Ausstattungswahl des Systems, wie WriteXml sie schreibt.</summary>
+        Public Property MitSchneefang As Boolean
+        Public Property MitErdung As Boolean
+        Public Property MitKabelkanal As Boolean
+        Public Property MitDachhakenUnterlage As Boolean
+        Public Property MitWindsogsicherung As Boolean
+        Public Property MitKlemmenVormontiert As Boolean
 
     End Class
 
