@@ -215,8 +215,8 @@ Partial Public Class UserGestellsystemLanvotra
 		For Each db_haken As Lanvotra.Artikel.Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung)
 
 			' Only hooks whose plan-hook flag matches istPlan are offered.
-			If istPlan = db_haken.ISTPLANHAKEN Then
-				If db_haken.ISTPLANHAKEN Then
+			If istPlan = db_haken.istPlan() Then
+				If db_haken.istPlan() Then
 					comboDBHaken.Items.Add(db_haken)
 				Else
 					comboDBHaken.Items.Add(db_haken)
