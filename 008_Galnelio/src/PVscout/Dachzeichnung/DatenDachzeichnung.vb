@@ -203,7 +203,7 @@ Namespace PVscout.Dachzeichnung
 
                             ' The check by Index keeps repeated reads from adding the same module
                             ' twice to a generator.
-                            For Each PVModule In pvGenerator.PV_Module
+                            For Each PVModule As Galnelio.Dachzeichnung.Data.PVModul In pvGenerator.PV_Module
                                 If PVModule.Index = tmpModul.Index Then
                                     modulExistiert = True
                                     Exit For
