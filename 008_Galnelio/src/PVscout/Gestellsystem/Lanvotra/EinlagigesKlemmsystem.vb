@@ -11,6 +11,11 @@ Partial Public Class EinlagigesKlemmsystem
     Implements Galnelio.[Interface].Gestellsystem.IEindimensionalesGestellsystem
     ' Screw article key for a normal module frame; holds its own name.
     Private Const Database_Lanvotra_SchraubeModulrahmenNormal As String = "Database_Lanvotra_SchraubeModulrahmenNormal"
+    ' Rail-type and substructure article keys of the Mini and in-roof builds; each holds its own name.
+    Private Const Database_LanvotraSchienentypArtNrMini As String = "Database_LanvotraSchienentypArtNrMini"
+    Private Const Database_LanvotraUnterkonstruktionMiniArtNr As String = "Database_LanvotraUnterkonstruktionMiniArtNr"
+    Private Const Database_LanvotraSchienentypArtNrIndachBauweise As String = "Database_LanvotraSchienentypArtNrIndachBauweise"
+    Private Const Database_LanvotraUnterkonstruktionIndachArtNr As String = "Database_LanvotraUnterkonstruktionIndachArtNr"
     ' The attribute that carries the rail type's assembly-qualified name.
     Private Const System_Klasse As String = "Typ"
 

@@ -11,6 +11,11 @@ Namespace PVscout.Gestellsystem.RALLATIX
 Partial Public Class ZweilagigesKlemmsystem
     Inherits BasisGestellRallaTix
     Implements IZweidimensionalesGestell
+    ' Article keys of the cross-connector screws and the A-type cross connector; each holds its own name.
+    Private Const ConstArtNrMobilrackM6x22SchraubeAnverbinderFuerKreuzverbinderKlemmsystem As String = "ConstArtNrMobilrackM6x22SchraubeAnverbinderFuerKreuzverbinderKlemmsystem"
+    Private Const ConstArtNrMobilrackM6x25SchraubeimckToebenDefaultklapptippfuerZ1Kreuzverbinder As String = "ConstArtNrMobilrackM6x25SchraubeimckToebenDefaultklapptippfuerZ1Kreuzverbinder"
+    Private Const ConstArtNrMobilrackM4x16SchraubefuerKreuzverbinderAundXLStandard As String = "ConstArtNrMobilrackM4x16SchraubefuerKreuzverbinderAundXLStandard"
+    Private Const ConstArtNrZweilagigerKreuzverbinderA As String = "ConstArtNrZweilagigerKreuzverbinderA"
 
     Public Sub New()
         MyBase.New()
