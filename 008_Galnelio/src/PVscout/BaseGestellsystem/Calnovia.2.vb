@@ -289,6 +289,19 @@ Namespace PVscout.BaseGestellsystem
         Public Property MitWindsogsicherung As Boolean
         Public Property MitKlemmenVormontiert As Boolean
 
+        ''' <summary>Die Vorgaben, die erzeugeIGestellsystem an das Klemmsystem weitergibt.</summary>
+        Public Property SchieneEinlagig As Global.Calnovia.Typ.Schienentyp
+        Public Property SchieneZweilagig As Global.Calnovia.Typ.Schienentyp
+        Public Property VerbindetSimsMitDach As Boolean
+        Public Property VerbindetZwischensimsMitDach As Boolean
+        Public Property VerbindetFirstMitDach As Boolean
+        Public Property VerbindetTraufeMitDach As Boolean
+        Public Property MitFirstAnpassung As Boolean
+        Public Property MitTraufenAnpassung As Boolean
+        Public Property ModuleAufFolie As Boolean
+        Public Property ModuleAufPappe As Boolean
+        Public Property AnzahlPfetten As Decimal
+
     End Class
 
 
