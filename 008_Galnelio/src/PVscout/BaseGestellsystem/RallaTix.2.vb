@@ -81,7 +81,7 @@ Namespace PVscout.BaseGestellsystem
                     ' Once a system is built, its hook wins over the value set here, and the built
                     ' system must derive from BasisGestellRallaTix or this cast throws. A new hook
                     ' takes effect only at the next erzeugeIGestellsystem.
-                    returnValue = CType(DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).Haken, Galnelio.Interface.Statik.IDachbefestigung)
+                    returnValue = CType(DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).Befestigungsmittel, Galnelio.Interface.Statik.IDachbefestigung)
                 End If
                 Return returnValue
             End Get
