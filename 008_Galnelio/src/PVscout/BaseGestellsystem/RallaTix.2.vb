@@ -276,11 +276,11 @@ Namespace PVscout.BaseGestellsystem
                 If TypeOf Me.IGestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem Then
                     ersteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem).SchienenTyp
                 ElseIf TypeOf Me.IGestellsystem Is PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then
-                    ' The two-layer system keeps its top rail as TraegerProfilArt, while the other
-                    ' two systems name it SchienenTyp.
-                    ersteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem).TraegerProfilArt
+                    ' The two-layer system keeps its top rail as ModulTraegerschienentyp, the insertion
+                    ' system as EinlegeSchienenTyp.
+                    ersteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem).ModulTraegerschienentyp
                 ElseIf TypeOf Me.IGestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlegeSystem Then
-                    ersteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem).SchienenTyp
+                    ersteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem).EinlegeSchienenTyp
                 End If
             End If
 
@@ -292,9 +292,9 @@ Namespace PVscout.BaseGestellsystem
 
             If Me.IGestellsystem IsNot Nothing Then
                 If TypeOf Me.IGestellsystem Is PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then
-                    zweiteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem).GrundProfilArt
+                    zweiteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem).GrundTraegerschienentyp
                 ElseIf TypeOf Me.IGestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlegeSystem Then
-                    zweiteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem).GrundProfilArt
+                    zweiteSchienenlage = DirectCast(Me.IGestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem).GrundTraegerschienentyp
                 End If
             End If
 
