@@ -90,7 +90,7 @@ Namespace PVscout.BaseGestellsystem
             ElseIf p_Art = Galnelio.Typ.Gestellsystem.AufstaenderungWinkel Then
                 ' The raised system takes its second rail type from the SOLO_05 profile. It still
                 ' gets the single-layer rail alongside it.
-                myAufstaenderungsSchiene = CType(Global.Calnovia.Typ.TraegerProfil.getInstance(Global.Calnovia.Typ.TraegerProfilArt.SOLO_05).Schienentyp, Global.Calnovia.Typ.Schienentyp)
+                myAufstaenderungsSchiene = Global.Calnovia.Typ.TraegerProfilArt.SOLO_05.getSchienentyp()
                 mySonnenEinfallwinkel_grad = m_SonnenEinfallwinkel_grad
                 myAnstellwinkel_grad = m_Anstellwinkel_grad
                 ' The foil flag is always passed as False here, whatever ModuleAufFolie says. The
