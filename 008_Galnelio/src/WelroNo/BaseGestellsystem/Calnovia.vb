@@ -233,14 +233,14 @@ Namespace PVscout.BaseGestellsystem
                         Me.TraegerProfilArt = OL.TraegerProfilArt.PROFI_05
                     End If
 
-                    schiene = DirectCast(Me.TraegerProfilArt.StandardSchiene, OL.Schienentyp)
+                    schiene = DirectCast(Me.TraegerProfilArt.getSchienentyp(), OL.Schienentyp)
                 End If
 
                 ' This covers a special-case rail whose Schienentyp is Nothing, which then gets
                 ' the profile's standard rail instead. TraegerProfilArt is not Nothing here in
                 ' either branch.
                 If schiene Is Nothing AndAlso Me.TraegerProfilArt IsNot Nothing Then
-                    schiene = DirectCast(Me.TraegerProfilArt.StandardSchiene, OL.Schienentyp)
+                    schiene = DirectCast(Me.TraegerProfilArt.getSchienentyp(), OL.Schienentyp)
                 End If
 
                 ' Can still be Nothing when the selected profile has no standard rail.
@@ -282,7 +282,7 @@ Namespace PVscout.BaseGestellsystem
                         Me.TraegerProfilArt = OL.TraegerProfilArt.PROFI_05
                     End If
 
-                    schiene = DirectCast(Me.TraegerProfilArt.StandardSchiene, OL.Schienentyp)
+                    schiene = DirectCast(Me.TraegerProfilArt.getSchienentyp(), OL.Schienentyp)
                 End If
 
                 Return schiene
