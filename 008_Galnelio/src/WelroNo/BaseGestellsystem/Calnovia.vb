@@ -35,8 +35,8 @@ Namespace PVscout.BaseGestellsystem
                 If Me.m_Klemmsystem IsNot Nothing Then
                     ' Both gaps take the same clamp gap. For example, a clamp gap of 20 mm gives
                     ' 20 mm horizontally and 20 mm vertically.
-                    m_AbstandPVModuleHorizontal_mm = m_Klemmsystem.Klemmabstand_mm
-                    m_AbstandPVModuleVertikal_mm = m_Klemmsystem.Klemmabstand_mm
+                    m_AbstandPVModuleHorizontal_mm = m_Klemmsystem.SpaltZwischenDenModulen_mm
+                    m_AbstandPVModuleVertikal_mm = m_Klemmsystem.SpaltZwischenDenModulen_mm
                 End If
 
             End Set
