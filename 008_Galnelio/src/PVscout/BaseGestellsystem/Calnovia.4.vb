@@ -65,7 +65,7 @@ Partial Public Class Calnovia
         schraubenString = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(273034)
         zusatzString = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(397540)
 
-        rahmenhoehe = p_PVModul.Rahmenhoehe
+        rahmenhoehe = p_PVModul.Dicke_mm
 
         ' Ranges are inclusive and the frame height is a Decimal. Values between the whole-number
         ' bounds, such as 30.5, or above 55, match no case, and hoehenString keeps its initial
