@@ -70,18 +70,18 @@ Partial Public Class FrmKundendaten
     ''' Ladet die Modul-Listen in die ListViews
     ''' </summary>
     Private Sub fillListViews()
-        fillListView(lvGespeicherteKunden)
-        fillListView(lvImportExport)
-        fillListView(lvCopy)
+        fillListView(lvListeOverview)
+        fillListView(lvListeImportExport)
+        fillListView(lvListeCopy)
     End Sub
 
     ''' <summary>
     ''' initialisiert die Modullisten
     ''' </summary>
     Private Sub initListViews()
-        initListView(lvGespeicherteKunden)
-        initListView(lvImportExport)
-        initListView(lvCopy)
+        initListView(lvListeOverview)
+        initListView(lvListeImportExport)
+        initListView(lvListeCopy)
     End Sub
 
     ''' <summary>
@@ -105,10 +105,10 @@ Partial Public Class FrmKundendaten
             .Clear()
 
             Dim colWidth As Integer
-            ' All three lists take their width from lvGespeicherteKunden. The column factors add
+            ' All three lists take their width from lvListeOverview. The column factors add
             ' up to 34 units, so a width of 700 gives a unit of 20 and 680 pixels of columns,
             ' which leaves a margin.
-            colWidth = CInt(Me.lvGespeicherteKunden.Width / 35)
+            colWidth = CInt(Me.lvListeOverview.Width / 35)
 
             .addColumn(New Galnelio.Controls.ColumnHeader("kd.nr", 2 * colWidth, HorizontalAlignment.Right))
             .addColumn(New Galnelio.Controls.ColumnHeader("kd.kundenName", 7 * colWidth, HorizontalAlignment.Left))

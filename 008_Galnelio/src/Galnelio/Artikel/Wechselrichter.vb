@@ -333,6 +333,14 @@ Namespace Galnelio.Artikel
         ''' </summary>
         Public Property ArrWechselrichterWirkungsgradkurven As Galnelio.Datentypen.WechselrichterWirkungsgradkurve() = New Galnelio.Datentypen.WechselrichterWirkungsgradkurve() {}
 
+        ''' <summary>Die Wirkungsgradkurven als Liste (wie ArrWechselrichterWirkungsgradkurven).</summary>
+        Public ReadOnly Property ListWirkungsgradkurve As List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
+            Get
+                If ArrWechselrichterWirkungsgradkurven Is Nothing Then Return New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
+                Return New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)(ArrWechselrichterWirkungsgradkurven)
+            End Get
+        End Property
+
         ''' <summary>
         ''' Wie die Auslegung die Stränge auf die MPP-Tracker verteilt.
         ''' </summary>

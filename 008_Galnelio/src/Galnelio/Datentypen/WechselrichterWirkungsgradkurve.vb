@@ -30,6 +30,32 @@ Namespace Galnelio.Datentypen
                                                       New PointF(30, p_Eta30), New PointF(50, p_Eta50), New PointF(100, p_Eta100)})
         End Sub
 
+        ''' <summary>Die Eingangsspannung der Kurve in V.</summary>
+        Public ReadOnly Property Spannung As Decimal
+            Get
+                Return Eingangsspannung_V
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Wirkungsgrad in % bei p_Last (% der Nennleistung): der Punkt dieser Last, zwischen zwei
+        ''' Punkten linear gemittelt, unter dem ersten bzw. über dem letzten Punkt dessen Wert; 0 ohne Punkte.
+        ''' </summary>
+        Public Function getWirkungsgrad(ByVal p_Last As Decimal) As Decimal
+            If arrPunkte Is Nothing OrElse arrPunkte.Length = 0 Then Return 0D
+            Dim punkte As PointF() = arrPunkte.OrderBy(Function(p) p.X).ToArray()
+            If p_Last <= CDec(punkte(0).X) Then Return CDec(punkte(0).Y)
+            For i As Integer = 1 To punkte.Length - 1
+                If p_Last <= CDec(punkte(i).X) Then
+                    Dim x0 As Decimal = CDec(punkte(i - 1).X), x1 As Decimal = CDec(punkte(i).X)
+                    Dim y0 As Decimal = CDec(punkte(i - 1).Y), y1 As Decimal = CDec(punkte(i).Y)
+                    If x1 = x0 Then Return y1
+                    Return y0 + (y1 - y0) * (p_Last - x0) / (x1 - x0)
+                End If
+            Next
+            Return CDec(punkte(punkte.Length - 1).Y)
+        End Function
+
     End Class
 
 End Namespace
