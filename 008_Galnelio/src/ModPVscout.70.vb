@@ -60,7 +60,7 @@ Partial Public Module ModPVscout
 			Dim DachmenuItem As New Galnelio.Controls.Menue.ToolStripMenuItem
 			Dim Dachname As String
 
-			Dachname = dach.ToStringSecure
+			Dachname = dach.Name
 			Dachname = GetDachNameGekuerzt(Dachname, False)
 
 			DachmenuItem.Text = Dachname
@@ -87,7 +87,7 @@ Partial Public Module ModPVscout
 
 			' The menu is enabled only when the multi-roof feature is unlocked and the sender has
 			' it active. The status text below is written only in that case.
-			getFrmMain().mnuLayoutDaecher.Enabled = IstMehrereDaecherFreigeschaltet() AndAlso sender.MehrereDaecherAktiv
+			getFrmMain().mnuLayoutDaecher.Enabled = IstMehrereDaecherFreigeschaltet() AndAlso sender.showMenuItemMehrereDaecher()
 
 			If getFrmMain().mnuLayoutDaecher.Enabled Then
 				If Not getFrmMain().Projektverwaltung Is Nothing Then
@@ -98,14 +98,14 @@ Partial Public Module ModPVscout
 								statusLabel = getFrmMain().lblStatusLabel_SoloDaecher
 								' The empty string adds no separator, so the first roof's name
 								' follows the project name directly.
-								statusLabel.Text = statusLabel.Text & "" & getErstesDach().ToStringSecure
+								statusLabel.Text = statusLabel.Text & "" & getErstesDach().Name
 							End If
 						End If
 					End If
 				End If
 			End If
 
-			getFrmMain().setzeStatusLeiste_PVGeneratorinfos(-1, -1, IstMehrereDaecherFreigeschaltet() AndAlso sender.MehrereDaecherAktiv)
+			getFrmMain().setzeStatusLeiste_PVGeneratorinfos(-1, -1, IstMehrereDaecherFreigeschaltet() AndAlso sender.showMenuItemMehrereDaecher())
 		End If
 	End Sub
 

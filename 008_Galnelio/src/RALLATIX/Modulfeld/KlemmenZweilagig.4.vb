@@ -20,7 +20,7 @@ Partial Public Class KlemmenZweilagig
         'Zuerst wird die nutzbare Gesamtlänge der Grundschienen ermittelt
         Dim minLaengeGrundSchiene As Double = 0
         For Each sch As Rail In GrundSchienen
-            minLaengeGrundSchiene = minLaengeGrundSchiene + sch.Laenge - minAbstM * 2
+            minLaengeGrundSchiene = minLaengeGrundSchiene + sch.Laenge_m - minAbstM * 2
         Next
         ' Average spacing is the usable rail length per module. For example, 12 m usable with 10
         ' modules gives 1.2 m.
@@ -35,7 +35,7 @@ Partial Public Class KlemmenZweilagig
             Dim maxAbstand As Double = minAbstand
             Dim randAbstandMin As Double = 0.1
             minAbstM = CM_m_Modulabstand_min(Modul)
-            Dim schienenLaenge As Double = leiste.Laenge
+            Dim schienenLaenge As Double = leiste.Laenge_m
             ' At least two points. For example, a 4.2 m rail with 0.1 m edge distance and 1.2 m
             ' spacing gives ceil(4.0 / 1.2 + 1) = 5.
             Dim anzahlPunkte As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * minAbstM) / maxAbstand + 1, 2)))
@@ -45,20 +45,20 @@ Partial Public Class KlemmenZweilagig
                 ' Edge values are divided by 10 to match rail coordinates, and the difference by
                 ' 100 to compare with the minimum edge distance.
                 Dim abstandOben As Double = Math.Abs(DachFlaeche.Rand_Oben / 10 - leiste.Oben) / 100
-                Dim abstandUnten As Double = Math.Abs(DachFlaeche.Rand_Unten / 10 - leiste.Unten) / 100
+                Dim abstandUnten As Double = Math.Abs(DachFlaeche.Rand_Unten / 10 - leiste.Bottom_cm) / 100
                 If abstandOben <= Randabstand_Senkrecht_min OrElse abstandUnten <= Randabstand_Senkrecht_min Then
                     ' Ten percent more points, rounded up, so 5 becomes 6 and 2 becomes 3.
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
             ElseIf DatenZeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
                 Dim abstandLinks As Double = Math.Abs(DachFlaeche.Rand_Links / 10 - leiste.Links) / 100
-                Dim abstandRechts As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Rechts) / 100
+                Dim abstandRechts As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Right_cm) / 100
                 If abstandLinks <= Randabstand_Waagrecht_min OrElse abstandRechts <= Randabstand_Waagrecht_min Then
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
             Else
                 ' For other roof types only the right edge is checked.
-                Dim abstandRand As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Rechts) / 100
+                Dim abstandRand As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Right_cm) / 100
                 If abstandRand <= Randabstand_Waagrecht_min Then
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
@@ -80,9 +80,9 @@ Partial Public Class KlemmenZweilagig
                     ' Overhanging systems run their rails along Y, so points advance in Y.
                     ' Otherwise they advance in X.
                     If Me.isUeberhaengendesMontagesystem Then
-                        punktLage = New PointF(leiste.Location_UTM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.Location_UTM.Y + minAbstM * 100 + i * punktAbstand_cm)
+                        punktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + minAbstM * 100 + i * punktAbstand_cm)
                     Else
-                        punktLage = New PointF(leiste.Location_UTM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        punktLage = New PointF(leiste.positionInCM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
                     Dim Befestigungspunkt As New RafterPoint(punktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
@@ -98,9 +98,9 @@ Partial Public Class KlemmenZweilagig
                 Dim randPunktLage As PointF = Nothing
                 For j As Integer = 0 To anzahlPunkte - 1
                     If Me.isUeberhaengendesMontagesystem Then
-                        randPunktLage = New PointF(leiste.Location_UTM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.Location_UTM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
+                        randPunktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
                     Else
-                        randPunktLage = New PointF(leiste.Location_UTM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        randPunktLage = New PointF(leiste.positionInCM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
                     Dim randBefestigungspunkt As New RafterPoint(randPunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
@@ -136,9 +136,9 @@ Partial Public Class KlemmenZweilagig
             For Each m As Dachkonstruktion In Modultraeger
                 Dim neuerBefestigungspunktLage As PointF = Nothing
                 If Me.isUeberhaengendesMontagesystem Then
-                    neuerBefestigungspunktLage = New PointF(m.Position_X + DatenZeichnung.RafterPoint_Hoehe * 0.5, g.Location_UTM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                    neuerBefestigungspunktLage = New PointF(m.Position_X + DatenZeichnung.RafterPoint_Hoehe * 0.5, g.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                 Else
-                    neuerBefestigungspunktLage = New PointF(g.Location_UTM.X + g.Size_UTM.Width * 0.5, m.getPosition_Y(True) + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                    neuerBefestigungspunktLage = New PointF(g.positionInCM.X + g.Size_UTM.Width * 0.5, m.getPosition_Y(True) + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                 End If
 
                 neueBefestigungspunkt = New RafterPoint(neuerBefestigungspunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)

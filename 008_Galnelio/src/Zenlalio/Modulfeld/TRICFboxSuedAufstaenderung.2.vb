@@ -87,7 +87,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
     End Function
     Private Sub setzeBodenschienen()
         ' Half the module width is passed as the horizontal spacing.
-        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor, Modulfeldbreite_m)
+        setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.getModulBreite_m(Me.ModulausrichtungHochkant) / 2, RoofElemente, Me.Skalierungsfaktor, Me.MaximaleBreite_m)
     End Sub
     Public Sub setzeBodenschienen(ByRef Schienen As List(Of Controls.Rail), ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of Controls.ModulSpalte)), ByVal SchienenbreiteEindimensional_m As Single, ByVal HorizontalAbstand_m As Single, ByVal RoofElemente As RoofElemente, ByVal skalierungsFaktor As Single, ByVal Modulfeldbreite_m As Double)
         '########## überlagern bzw. überschreiben
@@ -172,7 +172,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 Schienen.Add(t_stuetze)
                 ' Is compares references, so only modules whose UnterGestell is this very support
                 ' instance are grouped, keyed by their area type.
-                Dim t_gruppierungNachReihen As Dictionary(Of BasisGestellZenlalio.Bereich, List(Of Controls.PVModulTRICF)) = (From x1 In convert(PvModule) Where x1.UnterGestell Is t_stuetze Group By BereichModulTYP = x1.TypBereich Into listemod = Group).ToDictionary(Function(x2) x2.BereichModulTYP, Function(x2) x2.listemod.ToList)
+                Dim t_gruppierungNachReihen As Dictionary(Of BasisGestellZenlalio.Bereich, List(Of Controls.PVModulTRICF)) = (From x1 In convert(PvModule) Where x1.Stuetze Is t_stuetze Group By BereichModulTYP = x1.Bereich Into listemod = Group).ToDictionary(Function(x2) x2.BereichModulTYP, Function(x2) x2.listemod.ToList)
                 ' With a single area, two or more modules go through
                 ' FindeModulWelchesMehrAufStuezteLiegt sorted left to right, and a lone module
                 ' gets the support directly.
@@ -260,7 +260,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Return t_ret
     End Function
     Private Sub setzeModulTraeger()
-        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, PVModulbreite_m / 2, RoofElemente, OrientierungSkalierungsfaktor)
+        setzeModulTraeger(Me.Schienen, Me.ModulReihenVonOben, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.getModulBreite_m(Me.ModulausrichtungHochkant) / 2, RoofElemente, Me.Skalierungsfaktor)
     End Sub
 End Class
 End Namespace

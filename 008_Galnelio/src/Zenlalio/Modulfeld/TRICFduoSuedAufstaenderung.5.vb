@@ -32,7 +32,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     ' Math.Round rounds halves to even, so 2.5 becomes 2 and 3.5 becomes 4.
                     ' Overlapping modules give a negative gap, which ends up as Kleiner1Meter
                     ' unless it lies within 1 cm of the configured gap.
-                    Dim Abstand As Double = Math.Round(p_AusgangsModul.LinkeKante_cm - NachbarLinks.RechteKante_cm)
+                    Dim Abstand As Double = Math.Round(p_AusgangsModul.Left_cm - NachbarLinks.Right_cm)
                     ' The order of these tests matters. The exact-gap test must come before the
                     ' under-1-m test, or a normal gap below 100 would be reported as
                     ' Kleiner1Meter.
@@ -42,7 +42,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
@@ -51,18 +51,18 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     ' With several neighbours the highest enum value wins, so the declaration
                     ' order of EnumStatusAbstaende sets the priority. The equal branch changes
                     ' nothing.
-                    If p_AusgangsModul.StatusAbstaendeLinks = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeLinks Then
-                        p_AusgangsModul.StatusAbstaendeLinks = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandLinks = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandLinks Then
+                        p_AusgangsModul.StatusAbstandLinks = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul Links davon -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeLinks = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatRechtenNachbarn Then
@@ -75,31 +75,31 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' Same rules as the left side, with the gap taken from this module's right
                     ' edge to the neighbour's left edge.
-                    Dim Abstand As Double = Math.Round(NachbarRechts.LinkeKante_cm - p_AusgangsModul.RechteKante_cm)
+                    Dim Abstand As Double = Math.Round(NachbarRechts.Left_cm - p_AusgangsModul.Right_cm)
                     If Math.Abs(Abstand - p_AbsandHorizontal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeRechts = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeRechts Then
-                        p_AusgangsModul.StatusAbstaendeRechts = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandRechts = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandRechts Then
+                        p_AusgangsModul.StatusAbstandRechts = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist rechts davon -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeRechts = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatOberenNachbarn Then
@@ -112,31 +112,31 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' The vertical sides use the vertical gap and Laenge where the horizontal
                     ' sides use Breite.
-                    Dim Abstand As Double = Math.Round(p_AusgangsModul.ObereKante_cm - NachbarOben.UntereKante_cm)
+                    Dim Abstand As Double = Math.Round(p_AusgangsModul.Top_cm - NachbarOben.Bottom_cm)
                     If Math.Abs(Abstand - p_AbstandVertikal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeOben = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeOben = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeOben Then
-                        p_AusgangsModul.StatusAbstaendeOben = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandOben = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandOben Then
+                        p_AusgangsModul.StatusAbstandOben = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist oberhalb -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeOben = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Groesser5Meter
         End If
 
         If p_AusgangsModul.HatUnterenNachbarn Then
@@ -149,31 +149,31 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     Dim StatusAbstand As EnumStatusAbstaende = EnumStatusAbstaende.Unbekannt
                     ' Same rules as the top side, with the gap taken from this module's bottom
                     ' edge to the neighbour's top edge.
-                    Dim Abstand As Double = Math.Round(NachbarUnten.ObereKante_cm - p_AusgangsModul.UntereKante_cm)
+                    Dim Abstand As Double = Math.Round(NachbarUnten.Top_cm - p_AusgangsModul.Bottom_cm)
                     If Math.Abs(Abstand - p_AbstandVertikal_cm) <= 1 Then ' cm 'normal
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
                     ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
-                    ElseIf IstZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
+                    ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
                     ElseIf Abstand > 500 Then 'größer 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser5Meter
                     End If
 
-                    If p_AusgangsModul.StatusAbstaendeUnten = EnumStatusAbstaende.Unbekannt Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
-                    ElseIf p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
-                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstaendeUnten Then
-                        p_AusgangsModul.StatusAbstaendeUnten = StatusAbstand
+                    If p_AusgangsModul.StatusAbstandUnten = EnumStatusAbstaende.Unbekannt Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
+                    ElseIf p_AusgangsModul.StatusAbstandUnten = StatusAbstand Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
+                    ElseIf StatusAbstand > p_AusgangsModul.StatusAbstandUnten Then
+                        p_AusgangsModul.StatusAbstandUnten = StatusAbstand
                     End If
                 End If
             Next
         Else
             'Kein Modul ist unterhalb -> es ist ausgerückt
-            p_AusgangsModul.StatusAbstaendeUnten = EnumStatusAbstaende.Groesser5Meter
+            p_AusgangsModul.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter
         End If
 
     End Sub

@@ -6,7 +6,7 @@ Namespace welvinex.Typ
     ''' <summary>
     ''' Art der Zulässigkeit eines Befestigungssystems
     ''' </summary>
-    <Diagnostics.DebuggerDisplay("{" + NameOf(TextKey) + "}")>
+    <Diagnostics.DebuggerDisplay("{" + NameOf(Befestigungsart.TextKey) + "}")>
     Partial Public Class Befestigungsart
         Implements IXmlSerializable
 
@@ -43,15 +43,6 @@ Namespace welvinex.Typ
 
 #Region "Eigenschaften"
         Private m_TextKey As String
-
-        Public Property TextKey() As String
-            Get
-                Return m_TextKey
-            End Get
-            Set(ByVal value As String)
-                m_TextKey = value
-            End Set
-        End Property
 
         Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements IXmlSerializable.GetSchema
             Return Nothing
