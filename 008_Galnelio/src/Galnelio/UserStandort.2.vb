@@ -3,10 +3,10 @@ Imports Galnelio.Anlage.Aufdach
 Imports Galnelio.Standort
 
 
-Namespace Galnelio
+Namespace Global
 Partial Public Class UserStandort
-    Inherits UserControl
-    Implements Navigation.IControlUserMainFrame, Controls.IReloadable
+    Inherits Galnelio.UserControl
+    Implements Galnelio.Navigation.IControlUserMainFrame, Galnelio.Controls.IReloadable
 
 
     ''' <summary>
@@ -16,7 +16,7 @@ Partial Public Class UserStandort
     Private Sub pGelaendeKategorie5_Click(sender As Object, e As System.EventArgs)
         ' The cast throws if this handler is wired to a control of any other type. Acting only
         ' when the button is checked means no category is set for a button left unchecked.
-        If CType(sender, Controls.RadioButton.RadioButtonPicture).Checked Then
+        If CType(sender, Galnelio.Controls.RadioButton.RadioButtonPicture).Checked Then
             ' The current category is reduced to its standard's unknown value, so one case per
             ' standard covers every category of that standard. A standard with no case here falls
             ' through and leaves the category unchanged.
