@@ -13,6 +13,15 @@ Namespace Galnelio.Standort.Typ
             m_Value = p_Schneelastzone.m_Value
         End Sub
 
+        ''' <summary>Alle Schneelastzonen (die Shared-Werte dieser Klasse, aller Länder), wie Gelaendekategorie.Values.</summary>
+        Public Shared ReadOnly Property Values As Schneelastzone()
+            Get
+                Return GetType(Schneelastzone).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static) _
+                    .Where(Function(f) f.FieldType Is GetType(Schneelastzone)) _
+                    .Select(Function(f) CType(f.GetValue(Nothing), Schneelastzone)).ToArray()
+            End Get
+        End Property
+
     End Class
 
 End Namespace
