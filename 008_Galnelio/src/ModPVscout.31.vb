@@ -16,7 +16,7 @@ Partial Public Module ModPVscout
                         ' With fusing required, only boxes whose ma_Standardmodul is above zero
                         ' qualify.
                         If curModulverteiler.ma_Standardmodul > 0 And p_minAnzEingaenge <= curModulverteiler.maxAnzahlEingaenge _
-                                And curModulverteiler.strangueberwachung = p_stranueberwachung Then
+                                And curModulverteiler.Stringueberwachung = p_stranueberwachung Then
                             If erg Is Nothing Then
                                 erg = CType(curModulverteiler.Clone(), Galnelio.Artikel.Modulverteiler)
                             End If
@@ -31,7 +31,7 @@ Partial Public Module ModPVscout
                         ' Without fusing, only boxes whose ma_Standardmodul is exactly zero
                         ' qualify.
                         If curModulverteiler.ma_Standardmodul = 0 And p_minAnzEingaenge <= curModulverteiler.maxAnzahlEingaenge _
-                                And curModulverteiler.strangueberwachung = p_stranueberwachung Then
+                                And curModulverteiler.Stringueberwachung = p_stranueberwachung Then
                             If erg Is Nothing Then
                                 erg = CType(curModulverteiler.Clone(), Galnelio.Artikel.Modulverteiler)
                             End If
@@ -55,7 +55,7 @@ Partial Public Module ModPVscout
             For Each curModulverteiler In getModulverteilerDatabase()
                 If curModulverteiler.Aktiv Then
                     If curModulverteiler.Hersteller = p_Hersteller _
-                            AndAlso curModulverteiler.strangueberwachung = p_Stingueberwachung Then
+                            AndAlso curModulverteiler.Stringueberwachung = p_Stingueberwachung Then
                         If erg Is Nothing Then
                             erg = CType(curModulverteiler.Clone(), Galnelio.Artikel.Modulverteiler)
                         End If
