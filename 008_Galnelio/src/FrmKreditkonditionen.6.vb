@@ -54,7 +54,7 @@ Partial Public Class FrmKreditkonditionen
         ' Index changes while m_ByInit is set are ignored, so only a real selection changes the
         ' current condition and refreshes the GUI.
         If Not Me.m_ByInit Then
-            m_SelectedConditionIndex = comboKondtionen.SelectedIndex
+            m_SelectedConditionIndex = cboKonditionen.SelectedIndex
             schreibeWerteAufGui(Me, Me.m_Projekt)
         End If
     End Sub

@@ -3,12 +3,12 @@ Partial Class FrmKreditkonditionen
 
     Private WithEvents richTextBox1 As Galnelio.Controls.RichTextBox
     Private WithEvents checkBoxZinsteigerung As System.Windows.Forms.CheckBox
-    Friend WithEvents comboTilgungsart As Galnelio.Controls.ComboBox
+    Friend WithEvents cboTypKredit As Galnelio.Controls.ComboBox
     Friend WithEvents labKreditname As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage2 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage3 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage4 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboTilgungsfrequenz As Galnelio.Controls.ComboBox
+    Friend WithEvents cboTilgungsfrequenz As Galnelio.Controls.ComboBox
     Friend WithEvents labZinssteigerung As Galnelio.Controls.LabelLanguage
     Friend WithEvents NumericUpDownZinssteigerung As Galnelio.Controls.NumericUpDown
     Friend WithEvents labEinheitZinssteigerung As Galnelio.Controls.LabelLanguage
@@ -25,7 +25,7 @@ Partial Class FrmKreditkonditionen
     Friend WithEvents buVariantNeu As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buKonditionNeu As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buKonditionLoeschen As Galnelio.Controls.ButtonLanguage
-    Friend WithEvents comboKondtionen As Galnelio.Controls.ComboBox
+    Friend WithEvents cboKonditionen As Galnelio.Controls.ComboBox
     Friend WithEvents buQuicktipZinssteigerung As Galnelio.Controls.ButtonLanguage
     Friend WithEvents tbInfoZinssteigerung As Galnelio.Controls.TextBoxMaskedLanguage
 
