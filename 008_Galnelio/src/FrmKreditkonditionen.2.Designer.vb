@@ -164,16 +164,16 @@ Partial Class FrmKreditkonditionen
             btnLoeschen.TabIndex = 204
             btnLoeschen.Text = ""
             '
-            Me.pnlVarianten.Controls.Add(txbBezeichnung)
-            Me.pnlVarianten.Controls.Add(lblZinsbindungEinheit)
-            Me.pnlVarianten.Controls.Add(txbZinsbindung)
-            Me.pnlVarianten.Controls.Add(lblTilgungsfreiEinheit)
-            Me.pnlVarianten.Controls.Add(txbTilgungsfrei)
-            Me.pnlVarianten.Controls.Add(lblLaufzeitEinheit)
-            Me.pnlVarianten.Controls.Add(txbLaufzeit)
-            Me.pnlVarianten.Controls.Add(nudZinssatz)
-            Me.pnlVarianten.Controls.Add(lblZinssatzEinheit)
-            Me.pnlVarianten.Controls.Add(btnLoeschen)
+            Me.Panel1.Controls.Add(txbBezeichnung)
+            Me.Panel1.Controls.Add(lblZinsbindungEinheit)
+            Me.Panel1.Controls.Add(txbZinsbindung)
+            Me.Panel1.Controls.Add(lblTilgungsfreiEinheit)
+            Me.Panel1.Controls.Add(txbTilgungsfrei)
+            Me.Panel1.Controls.Add(lblLaufzeitEinheit)
+            Me.Panel1.Controls.Add(txbLaufzeit)
+            Me.Panel1.Controls.Add(nudZinssatz)
+            Me.Panel1.Controls.Add(lblZinssatzEinheit)
+            Me.Panel1.Controls.Add(btnLoeschen)
 
             variantenControls = New List(Of Control)
             variantenControls.Add(txbBezeichnung)

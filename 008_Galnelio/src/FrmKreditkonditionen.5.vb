@@ -11,7 +11,7 @@ Partial Public Class FrmKreditkonditionen
 #Region "Varianten"
 
     ''' <summary>
-    ''' Adds one loan variant as a new row of ten controls in pnVarianten and stores a new Variante
+    ''' Adds one loan variant as a new row of ten controls in Panel1 and stores a new Variante
     ''' under the currently selected condition. m_SelectedConditionIndex must be a valid index into
     ''' m_listeKonditionen.
     ''' </summary>
@@ -169,16 +169,16 @@ Partial Public Class FrmKreditkonditionen
         lButton.TabIndex = 204
         lButton.TextLanguageText = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(96504)
 
-        Me.pnVarianten.Controls.Add(lTB0)
-        Me.pnVarianten.Controls.Add(lLabel2)
-        Me.pnVarianten.Controls.Add(lTextBox2)
-        Me.pnVarianten.Controls.Add(lLabel1)
-        Me.pnVarianten.Controls.Add(lTextBox1)
-        Me.pnVarianten.Controls.Add(lLabel0)
-        Me.pnVarianten.Controls.Add(lTextBox0)
-        Me.pnVarianten.Controls.Add(nudLaufzeit)
-        Me.pnVarianten.Controls.Add(lLabel3)
-        Me.pnVarianten.Controls.Add(lButton)
+        Me.Panel1.Controls.Add(lTB0)
+        Me.Panel1.Controls.Add(lLabel2)
+        Me.Panel1.Controls.Add(lTextBox2)
+        Me.Panel1.Controls.Add(lLabel1)
+        Me.Panel1.Controls.Add(lTextBox1)
+        Me.Panel1.Controls.Add(lLabel0)
+        Me.Panel1.Controls.Add(lTextBox0)
+        Me.Panel1.Controls.Add(nudLaufzeit)
+        Me.Panel1.Controls.Add(lLabel3)
+        Me.Panel1.Controls.Add(lButton)
 
         ' The same ten controls as were added to the panel, kept together so the row can be
         ' handled as one unit.
