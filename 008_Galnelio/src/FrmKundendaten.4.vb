@@ -80,14 +80,14 @@ Partial Public Class FrmKundendaten
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The action buttons stay hidden until the next change of selection in the overview shows
         ' them again.
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If Not m_kundendatenListe Is Nothing AndAlso Not lvKundendaten.SelectedItems Is Nothing AndAlso Not lvKundendaten.SelectedItems(0) Is Nothing Then
+        If Not m_kundendatenListe Is Nothing AndAlso Not lvListeOverview.SelectedItems Is Nothing AndAlso Not lvListeOverview.SelectedItems(0) Is Nothing Then
             For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
                 ' The selected row is matched to a contact by first name (column 1) and place
                 ' (column 2) only, with a case-sensitive comparison. If several contacts share
                 ' both values, the first one in the list is used.
-                If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+                If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                     m_aktuellZuEditierenderKontakt = kunde
                     zeigeKundendaten(kunde)
                     userRegisterkarten.selectRegisterkarte("")
@@ -100,12 +100,12 @@ Partial Public Class FrmKundendaten
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buUebernehmeKundendaten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' A clone, not the list entry, is passed to the event.
                 Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
                 RaiseEvent uebernehmeKundendaten(Me, uebernommeneKundendaten)
@@ -117,12 +117,12 @@ Partial Public Class FrmKundendaten
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim iDuplicate As Integer = 0
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
                 ' Same renaming scheme as the import, so the copy never collides with an existing
                 ' contact.
@@ -146,11 +146,11 @@ Partial Public Class FrmKundendaten
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        setButtonsVisible(False)
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        enableOverviewButtons(False)
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' If the contact being deleted is open in the editor, the editor is cleared first
                 ' so it no longer refers to a removed contact.
                 If kunde.Equals(m_aktuellZuEditierenderKontakt) Then
@@ -184,17 +184,17 @@ Partial Public Class FrmKundendaten
 
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Protected Sub lvListeCopy_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If lvKundendatenKopieren Is Nothing Then Exit Sub
+        If lvListeCopy Is Nothing Then Exit Sub
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Protected Sub lvListeOverview_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If pOverview Is Nothing OrElse buEdit Is Nothing OrElse buLoeschen Is Nothing Then Exit Sub
 
         ' Edit, copy and delete work on the selected row, so their buttons follow the selection.
-        If lvKundendaten.SelectedItems.Count > 0 Then
-            setButtonsVisible(True)
+        If lvListeOverview.SelectedItems.Count > 0 Then
+            enableOverviewButtons(True)
         Else
-            setButtonsVisible(False)
+            enableOverviewButtons(False)
         End If
     End Sub
 #End Region
