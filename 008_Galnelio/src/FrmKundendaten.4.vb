@@ -56,12 +56,12 @@ Partial Public Class FrmKundendaten
         If Not kunde Is Nothing Then
             Dim iDuplicate As Integer
             For Each k As Galnelio.Kontakt.Kundendaten In kunde
-                If Me.findKontakt(k) Then
+                If Me.testeObKundendatenSchonVorhandenIst(k) Then
                     ' The first rename passes -1. If that name is also taken, the suffixes 1, 2,
-                    ' 3, … are tried until findKontakt no longer finds a match.
+                    ' 3, … are tried until testeObKundendatenSchonVorhandenIst no longer finds a match.
                     renameKundendatenWegenKopieren(k, -1)
                     iDuplicate = 1
-                    While findKontakt(k)
+                    While testeObKundendatenSchonVorhandenIst(k)
                         renameKundendatenWegenKopieren(k, iDuplicate)
                         iDuplicate += 1
                     End While
@@ -128,7 +128,7 @@ Partial Public Class FrmKundendaten
                 ' contact.
                 renameKundendatenWegenKopieren(kopieDerKundendaten, -1)
                 iDuplicate = 1
-                While (findKontakt(kopieDerKundendaten) = True)
+                While (testeObKundendatenSchonVorhandenIst(kopieDerKundendaten) = True)
                     renameKundendatenWegenKopieren(kopieDerKundendaten, iDuplicate)
                     iDuplicate += 1
                 End While
