@@ -89,7 +89,7 @@ Partial Public Class FrmKundendaten
                 ' both values, the first one in the list is used.
                 If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                     m_aktuellZuEditierenderKontakt = kunde
-                    zeigeKundendaten(kunde)
+                    schreibeWerte(kunde)
                     userRegisterkarten.selectRegisterkarte("")
                     Exit Sub
                 End If
@@ -107,7 +107,7 @@ Partial Public Class FrmKundendaten
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
             If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' A clone, not the list entry, is passed to the event.
-                Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
+                Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 RaiseEvent uebernehmeKundendaten(Me, uebernommeneKundendaten)
                 setStatus(m_toString(""))
                 Exit For
@@ -123,7 +123,7 @@ Partial Public Class FrmKundendaten
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
             If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
-                Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
+                Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 ' Same renaming scheme as the import, so the copy never collides with an existing
                 ' contact.
                 renameKundendatenWegenKopieren(kopieDerKundendaten, -1)
@@ -155,7 +155,7 @@ Partial Public Class FrmKundendaten
                 ' so it no longer refers to a removed contact.
                 If kunde.Equals(m_aktuellZuEditierenderKontakt) Then
                     m_aktuellZuEditierenderKontakt = Nothing
-                    zeigeKundendaten(Nothing)
+                    schreibeWerte(Nothing)
                 End If
                 m_kundendatenListe.Remove(kunde)
                 If Not m_kundendatenListe Is Nothing Then
