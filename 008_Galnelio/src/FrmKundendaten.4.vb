@@ -74,7 +74,7 @@ Partial Public Class FrmKundendaten
             Next
         End If
 
-        reqFill()
+        fillListViews()
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -137,7 +137,7 @@ Partial Public Class FrmKundendaten
                     RaiseEvent schreibeKundendatenListeInBenutzerDatenbank(Me, m_kundendatenListe)
                     setStatus(m_toString(Galnelio.Sprache.SCR.Erstellt))
                 End If
-                reqFill()
+                fillListViews()
                 ' The list was changed inside the For Each, so the loop must end here. Continuing
                 ' would make the enumerator throw.
                 Exit For
@@ -162,7 +162,7 @@ Partial Public Class FrmKundendaten
                     RaiseEvent schreibeKundendatenListeInBenutzerDatenbank(Me, m_kundendatenListe)
                     setStatus(m_toString(""))
                 End If
-                reqFill()
+                fillListViews()
                 ' Leaving right after Remove is required, because continuing the For Each over the
                 ' changed list would throw.
                 Exit Sub
