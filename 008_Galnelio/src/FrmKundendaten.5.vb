@@ -27,11 +27,11 @@ Partial Public Class FrmKundendaten
     Inherits FrmDatabase
 
     Private Sub buSave_Click(sender As Object, e As EventArgs)
-        If Not pruefeEingaben() Then Exit Sub
+        If Not checkValues() Then Exit Sub
 
         resetStatus()
 
-        Dim vKundendaten As Galnelio.Kontakt.Kundendaten = getKundendatenFromFormular()
+        Dim vKundendaten As Galnelio.Kontakt.Kundendaten = getBenutzerKundendaten()
 
         ' If the form yields no data, nothing is saved and the page and list stay as they are.
         If vKundendaten IsNot Nothing Then
@@ -59,7 +59,7 @@ Partial Public Class FrmKundendaten
 
             file_open(Nothing)
 
-            fillListeOverview()
+            fillListView(lvListeOverview)
         End If
 
     End Sub
@@ -127,7 +127,7 @@ Partial Public Class FrmKundendaten
 
 
     Private Sub buNew2Close_Click(sender As Object, e As EventArgs)
-        setKundendatenInFormular(Nothing)
+        schreibeWerte(Nothing)
 
         schliesseNeuenKunden()
     End Sub
