@@ -190,9 +190,9 @@ Partial Public Class FrmAnsprechpartner
         If Not p_liste Is Nothing Then
             'Datenbank-Infos in die UI
             For AnsprechpartnerIndex = 0 To p_liste.Count - 1
-                ' Only contacts for which add_ansprechpartner_aus_benutzerdatenbank_in_lists
+                ' Only contacts for which testeObAnsprechpartnerSchonVorhandenIst
                 ' returns False are appended to m_AnsprechpartnerListe.
-                If Not Me.add_ansprechpartner_aus_benutzerdatenbank_in_lists(p_liste(AnsprechpartnerIndex), True) Then
+                If Not Me.testeObAnsprechpartnerSchonVorhandenIst(p_liste(AnsprechpartnerIndex), True) Then
                     ' The list is created on demand, because the form may not have loaded any
                     ' contacts yet.
                     If Me.m_AnsprechpartnerListe Is Nothing Then
@@ -205,11 +205,11 @@ Partial Public Class FrmAnsprechpartner
             ' The handler receives the whole list, not just the imported entries.
             RaiseEvent SchreibeAnsprechpartnerListeInBenutzerDatenbank(Me, Me.m_AnsprechpartnerListe)
 
-            Me.ClearListView()
+            Me.fillListViews()
         End If
 
         ' Clears the edit fields and the search text after an import.
-        Me.schreibeAnsprechpartnerImGUI(Nothing)
+        Me.schreibeWerte(Nothing)
         Me.tbSuche.Text = ""
 
     End Sub
@@ -223,7 +223,7 @@ Partial Public Class FrmAnsprechpartner
         Me.setVorausplanung(False)
 
         'Die Adresse übernehmen
-        Me.schreibeAnsprechpartnerImGUI(Me.getBenutzerAnsprechpartnerVonListView(Me.lsvAnsprechpartner))
+        Me.schreibeWerte(Me.getBenutzerAnsprechpartnerVonListView(Me.lsvAnsprechpartner))
 
         Me.tbSuche.Text = ""
     End Sub
@@ -278,7 +278,7 @@ Partial Public Class FrmAnsprechpartner
 
             RaiseEvent SchreibeAnsprechpartnerListeInBenutzerDatenbank(Me, Me.m_AnsprechpartnerListe)
 
-            Me.ClearListView()
+            Me.fillListViews()
         End If
     End Sub
 
