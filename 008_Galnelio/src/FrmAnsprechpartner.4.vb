@@ -19,9 +19,9 @@ Partial Public Class FrmAnsprechpartner
         If buEdit IsNot Nothing AndAlso buDelete IsNot Nothing AndAlso pOverview IsNot Nothing Then
             ' Edit and delete are enabled only while an item is selected.
             If (lvListeOverview.SelectedItems.Count > 0) Then
-                enableButtons(True)
+                enableOverviewButtons(True)
             Else
-                enableButtons(False)
+                enableOverviewButtons(False)
             End If
         End If
     End Sub
@@ -35,7 +35,7 @@ Partial Public Class FrmAnsprechpartner
         Dim ansprechpartner As Ansprechpartner = Nothing
         Dim gefunden As Boolean = False
 
-        If Not pruefeEingaben() Then
+        If Not checkValues() Then
             Exit Sub
         End If
         ' An empty list is replaced as well as a missing one.
@@ -47,7 +47,7 @@ Partial Public Class FrmAnsprechpartner
 
         ' An entry reported as existing leaves here with the save message, before the list is
         ' changed or written.
-        If existiertAnsprechpartner(ansprechpartner, False) Then
+        If testeObAnsprechpartnerSchonVorhandenIst(ansprechpartner, False) Then
             Call showSaveSuccessful(Translation.Language.Translation.getTranslation("Neuen Ansprechpartner hinzugefügt."))
             Exit Sub
         End If
@@ -144,7 +144,7 @@ Partial Public Class FrmAnsprechpartner
                 buDelete.Visible = False
                 ' Edit and delete are disabled as well as hidden, and the close button takes their
                 ' place.
-                enableButtons(False)
+                enableOverviewButtons(False)
                 buNew2Close.Visible = True
                 buNew2Close.Enabled = True
             End If
@@ -187,7 +187,7 @@ Partial Public Class FrmAnsprechpartner
         Dim ansprechpartnerKopie As Ansprechpartner = Nothing
 
         ' The buttons are disabled first, so they stay off even when a check below returns early.
-        enableButtons(False)
+        enableOverviewButtons(False)
 
         If m_AnsprechpartnerListe Is Nothing Then Exit Sub
         If lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
@@ -209,7 +209,7 @@ Partial Public Class FrmAnsprechpartner
 
                     ' Numbering starts at 1 and rises until no entry matches. For example, if the
                     ' plain copy name and number 1 are both taken, the copy ends up with number 2.
-                    While existiertAnsprechpartner(ansprechpartnerKopie, False)
+                    While testeObAnsprechpartnerSchonVorhandenIst(ansprechpartnerKopie, False)
                         Call renameAnsprechpartnerWegenKopieren(ansprechpartnerKopie, countLoopChildren)
                         countLoopChildren += 1
                     End While
