@@ -64,8 +64,8 @@ Partial Public Class FrmAnsprechpartner
             If Me.m_AnsprechpartnerListe(index).Nachname.Equals(ansprechpartner.Nachname, StringComparison.CurrentCultureIgnoreCase) Then
                 If Me.m_AnsprechpartnerListe(index).Vorname.Equals(ansprechpartner.Vorname, StringComparison.CurrentCultureIgnoreCase) Then
                     gefunden = True
-                    Me.m_AnsprechpartnerListe(index).Phone = labPhone.Text
-                    Me.m_AnsprechpartnerListe(index).Mobile = labMobile.Text
+                    Me.m_AnsprechpartnerListe(index).Telefon = labPhone.Text
+                    Me.m_AnsprechpartnerListe(index).Mobil = labMobile.Text
                     Me.m_AnsprechpartnerListe(index).Email = labEmail.Text
                 End If
             End If
@@ -200,7 +200,7 @@ Partial Public Class FrmAnsprechpartner
                 If ansprechpartner.Vorname.Trim().Equals(lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
 
                     'kopiere Ansprechpartner aus einer im Programm abgelegten Liste in eine anderen
-                    ansprechpartnerKopie = ansprechpartner.Kopie()
+                    ansprechpartnerKopie = ansprechpartner.Copy()
 
                     Call renameAnsprechpartnerWegenKopieren(ansprechpartnerKopie, -1)
 
