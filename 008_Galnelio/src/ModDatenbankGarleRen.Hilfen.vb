@@ -4,6 +4,12 @@
 Partial Module ModDatenbankGarleRen
 
     ''' <summary>
+    ''' The marker that the module assignment wraps external modules' IDs in and appends to a framed
+    ''' module's article number; a key, holding its own name.
+    ''' </summary>
+    Friend Const c_PVScoutMissingValue As String = "c_PVScoutMissingValue"
+
+    ''' <summary>
     ''' Whether a bracket of the database is current, that is still available (istVerfuegbar), so that
     ''' the lookup never hands out a discontinued one.
     ''' </summary>

@@ -62,8 +62,8 @@ Partial Public Module ModPVscout
                 ' The stored selection is cleared whenever the result list is replaced.
                 Projekt.setSelectetAuslegung(g_projekt, Nothing)
 
-                StatusMonitor.removeMessage(StatusMonitor.StatusMonitor)
-                StatusMonitor.displayMessage(StatusMonitor.StatusMonitor, SprachDictionary.getInstance().getString(320472), False)
+                StatusMonitor.EventHandling.resetStatusMonitorSub(up(), StatusMonitor.Message.DUMMY.Channel)
+                addMsg(up(), New StatusMonitor.Objekt(SprachDictionary.getInstance().getString(320472), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
             End If
 
             ' Built before the check so the same message can be shown on failure or removed on
@@ -129,8 +129,8 @@ Partial Public Module ModPVscout
 
             ' Also runs after an exception, so progress display and the general message are never
             ' left in the running state.
-            StatusMonitor.hideProgress(StatusMonitor.StatusMonitor)
-            StatusMonitor.removeMessage(StatusMonitor.StatusMonitor)
+            g_dlgMain.resetWaiting()
+            StatusMonitor.EventHandling.resetStatusMonitorSub(up(), StatusMonitor.Message.DUMMY.Channel)
         End Try
 
     End Sub

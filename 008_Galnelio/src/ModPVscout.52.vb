@@ -36,10 +36,10 @@ Partial Public Module ModPVscout
         ' refreshed even when nothing was added.
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
-        statusmessage = StatusMonitor.pruefeMessage(StatusMonitor.Message.HINWEISE_STUECKLISTE)
+        statusmessage = StatusMonitor.Message.HINWEISE_STUECKLISTE
         statusobje = New StatusMonitor.Objekt(statusmessage, StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS)
-        StatusMonitor.SchreibeHinweis(GlobaleFunktionen.callstack(), getHinweisText(99))
-        StatusMonitor.AdminPruefung(GlobaleFunktionen.callstack(), statusobje)
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), New StatusMonitor.Objekt(getHinweisText(99), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), statusobje)
 
     End Sub
 
@@ -123,7 +123,7 @@ Partial Public Module ModPVscout
 
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
-        StatusMonitor.SchreibeHinweis(GlobaleFunktionen.callstack(), getHinweisText(98))
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), New StatusMonitor.Objekt(getHinweisText(98), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
     End Sub
 
 
