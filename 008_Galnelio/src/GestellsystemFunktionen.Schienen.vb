@@ -265,6 +265,70 @@ Partial Module GestellsystemFunktionen
         Next
     End Sub
 
+    ''' <summary>
+    ''' Sets the insertion rails of a one-layer insertion system (the modules slide in between two
+    ''' rails): one rail along each edge of every module row (rails across, schienenrichtung_quer) or
+    ''' column, in the middle of the gap p_ModulAbstand_m to the neighbour, so that two neighbouring
+    ''' rows share the rail between them; each runs past the row's (column's) ends by one end-clamp
+    ''' distance plus the tolerance, centred on it, and is Schienenbreite_m wide, centred on its line.
+    ''' Pieces on one line are joined (Strecke.bildeStrecken) into one rail each. Inputs in mm, rails
+    ''' in cm.
+    ''' Example: two rows 3400 mm long and 1000 mm high at keys 0 and 1020 (0.02 m gap), 0.05 m end
+    ''' clamp, 0.02 m tolerance: rails on the lines -10, 1010 and 2030 mm, each 3520 mm long.
+    ''' </summary>
+    Public Sub setzeSchienenEinlegeschienen(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail),
+                                            ByVal ModulSpaltenVonLinks As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte)),
+                                            ByVal ModulReihenVonOben As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulReihe)),
+                                            ByVal EndklemmAbstand_m As Decimal,
+                                            ByVal Schienenbreite_m As Decimal,
+                                            ByVal skalierungsFaktor As Single,
+                                            ByVal RoofElemente As Object,
+                                            ByVal schienenrichtung_quer As Boolean,
+                                            ByVal p_toleranz_m As Decimal,
+                                            ByVal p_ModulAbstand_m As Decimal)
+        Dim zugabe_mm As Double = Convert.ToDouble((2 * EndklemmAbstand_m + p_toleranz_m) * 1000)
+        Dim halberAbstand_mm As Double = Convert.ToDouble(p_ModulAbstand_m * 1000) / 2
+        Dim linien As New SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke))
+
+        If schienenrichtung_quer Then
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulReihe)) In ModulReihenVonOben
+                For Each reihe As Galnelio.Dachzeichnung.Controls.ModulReihe In eintrag.Value
+                    Dim laenge_mm As Double = reihe.Laenge_mm + zugabe_mm
+                    Dim links_mm As Double = (reihe.X_Links_mm + reihe.X_Rechts_mm) / 2 - laenge_mm / 2
+                    fuegeStreckeHinzu(linien, Math.Round(eintrag.Key - halberAbstand_mm, 1), New Galnelio.Dachzeichnung.Strecke(links_mm, links_mm + laenge_mm))
+                    fuegeStreckeHinzu(linien, Math.Round(eintrag.Key + reihe.Hoehe_mm + halberAbstand_mm, 1), New Galnelio.Dachzeichnung.Strecke(links_mm, links_mm + laenge_mm))
+                Next
+            Next
+        Else
+            For Each eintrag As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte)) In ModulSpaltenVonLinks
+                For Each spalte As Galnelio.Dachzeichnung.Controls.ModulSpalte In eintrag.Value
+                    Dim laenge_mm As Double = spalte.Laenge_mm + zugabe_mm
+                    Dim oben_mm As Double = (spalte.Y_Oben_mm + spalte.Y_Unten_mm) / 2 - laenge_mm / 2
+                    fuegeStreckeHinzu(linien, Math.Round(eintrag.Key - halberAbstand_mm, 1), New Galnelio.Dachzeichnung.Strecke(oben_mm, oben_mm + laenge_mm))
+                    fuegeStreckeHinzu(linien, Math.Round(eintrag.Key + spalte.ElementBreite_mm + halberAbstand_mm, 1), New Galnelio.Dachzeichnung.Strecke(oben_mm, oben_mm + laenge_mm))
+                Next
+            Next
+        End If
+
+        Dim breite_cm As Single = Convert.ToSingle(Schienenbreite_m * 100)
+        For Each linie As KeyValuePair(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)) In linien
+            For Each abschnitt As Galnelio.Dachzeichnung.Strecke In Galnelio.Dachzeichnung.Strecke.bildeStrecken(linie.Value)
+                Dim position As PointF
+                Dim groesse As SizeF
+                If schienenrichtung_quer Then
+                    position = New PointF(CSng(abschnitt.Start / 10), CSng(linie.Key / 10) - breite_cm / 2)
+                    groesse = New SizeF(CSng(abschnitt.Laenge / 10), breite_cm)
+                Else
+                    position = New PointF(CSng(linie.Key / 10) - breite_cm / 2, CSng(abschnitt.Start / 10))
+                    groesse = New SizeF(breite_cm, CSng(abschnitt.Laenge / 10))
+                End If
+                Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(position, skalierungsFaktor, DirectCast(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), groesse, New List(Of Integer), Galnelio.Dachzeichnung.enumArtDerSchiene.EINLEGESCHIENE)
+                schiene.Selected = True
+                Schienen.Add(schiene)
+            Next
+        Next
+    End Sub
+
     Private Sub fuegeStreckeHinzu(ByVal r_Linien As SortedDictionary(Of Double, List(Of Galnelio.Dachzeichnung.Strecke)), ByVal p_Position_mm As Double, ByVal p_Strecke As Galnelio.Dachzeichnung.Strecke)
         If Not r_Linien.ContainsKey(p_Position_mm) Then r_Linien.Add(p_Position_mm, New List(Of Galnelio.Dachzeichnung.Strecke))
         r_Linien(p_Position_mm).Add(p_Strecke)

@@ -58,4 +58,30 @@ Public Class GestellsystemFunktionenTest
         End Using
     End Sub
 
+    ' Insertion rails of a one-layer insertion system: two rows of one module 1700 mm wide and
+    ' 1000 mm high, the rows 20 mm apart (tops at 0 and 1020 mm). Each row gets a rail in the middle
+    ' of the gap on both edges, the two rows share the middle one: lines at 0 - 10 = -10,
+    ' 1000 + 10 = 1010 and 2020 + 10 = 2030 mm. Each runs 1700 + 2 * 50 + 20 = 1820 mm, centred on
+    ' the row (x from -60 mm), 4 cm wide centred on its line: tops at -1 - 2 = -3, 99 and 201 cm.
+    <Fact>
+    Public Sub Einlegeschienen_an_den_Reihenkanten_teilen_sich_die_Fuge()
+        Using fenster As New Form()
+            Dim dachElemente As RoofElemente = NeuesDach(fenster).RoofElemente
+            Dim reihen As New SortedDictionary(Of Double, List(Of Controls.ModulReihe))
+            For Each oben_mm As Integer In {0, 1020}
+                Dim modul As New Controls.PVModul()
+                modul.sizeInMM = New Size(1700, 1000)
+                modul.PositionInMM = New Point(0, oben_mm)
+                reihen.Add(oben_mm, New List(Of Controls.ModulReihe) From {New Controls.ModulReihe(New List(Of Controls.PVModul) From {modul})})
+            Next
+            Dim schienen As New List(Of Controls.Rail)
+
+            GestellsystemFunktionen.setzeSchienenEinlegeschienen(schienen, New SortedDictionary(Of Double, List(Of Controls.ModulSpalte)), reihen, 0.05D, 0.04D, 1, dachElemente, True, 0.02D, 0.02D)
+
+            Assert.Equal({-3.0F, 99.0F, 201.0F}, schienen.Select(Function(r) r.Top_cm).ToArray())
+            Assert.All(schienen, Sub(r) Assert.Equal(New SizeF(182, 4), r.RailSize))
+            Assert.All(schienen, Sub(r) Assert.Equal(-6.0F, r.Left_cm))
+        End Using
+    End Sub
+
 End Class
