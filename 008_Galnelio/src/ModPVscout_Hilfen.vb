@@ -126,6 +126,16 @@ Partial Public Module ModPVscout
         End Get
     End Property
 
+    ''' <summary>
+    ''' The roof drawing being edited (the selected one), which the survey import (Module.Main) sizes and
+    ''' fills after it has put a drawing in place.
+    ''' </summary>
+    Private ReadOnly Property m_dachzeichnung_Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return getAktiveDachzeichnung()
+        End Get
+    End Property
+
     ''' <summary>A roof of the project by its number, Nothing if there is none.</summary>
     Private Function sucheDach(ByVal p_DachID As Integer) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return Nothing

@@ -44,9 +44,9 @@ Namespace Global
             If m_dachzeichnung_Dachzeichnung Is Nothing Then
                 ' Every branch assigns new drawing data and then calls aktualisiereAnzeige(0). The
                 ' code below assumes m_dachzeichnung_Dachzeichnung is set after that call.
-                If g_Hauptfenster.Arbeitsbereich.AktiveAnsicht IsNot Nothing AndAlso TypeOf g_Hauptfenster.Arbeitsbereich.AktiveAnsicht Is GUI.PVGenerator.UserDachZeichnung Then
-                    If CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung IsNot Nothing Then
-                        g_projekt.Auslegung.DatenDachzeichnung = CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung.getDatenDachzeichnung(CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung.Daten, False, True)
+                If GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) IsNot Nothing AndAlso TypeOf GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) Is GUI.PVGenerator.UserDachZeichnung Then
+                    If CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung IsNot Nothing Then
+                        g_projekt.Auslegung.DatenDachzeichnung = CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.getDatenDachzeichnung(CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.Daten, False, True)
                         aktualisiereAnzeige(0)
                     Else
                         Dim l_DatenDachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
@@ -139,8 +139,8 @@ Namespace Global
             m_dachzeichnung_Dachzeichnung.HalleAnzeigen = True
 
             ' When another view is active, only the data changes and nothing is redrawn.
-            If g_Hauptfenster.Arbeitsbereich.AktiveAnsicht IsNot Nothing AndAlso TypeOf g_Hauptfenster.Arbeitsbereich.AktiveAnsicht Is GUI.PVGenerator.UserDachZeichnung Then
-                CType(g_Hauptfenster.Arbeitsbereich.AktiveAnsicht, GUI.PVGenerator.UserDachZeichnung).Zeichnung.refreshOutput(m_dachzeichnung_Dachzeichnung)
+            If GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) IsNot Nothing AndAlso TypeOf GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) Is GUI.PVGenerator.UserDachZeichnung Then
+                CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.refreshOutput(m_dachzeichnung_Dachzeichnung)
             End If
         End Sub
 
