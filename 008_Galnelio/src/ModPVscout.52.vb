@@ -18,7 +18,7 @@ Partial Public Module ModPVscout
 
         ' The list is created lazily because a reset leaves it as Nothing.
         If g_projekt.Stückliste Is Nothing Then
-            g_projekt.Stückliste = New Galnelio.Stueckliste.BillOfMaterialsListe
+            g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
         End If
 
         If olddata IsNot Nothing Then
@@ -119,7 +119,7 @@ Partial Public Module ModPVscout
     Private Sub g_dlgMain_SetzeStuecklisteZurueck(sender As Object, e As Object, p_func As Object)
         ' Setting the list to Nothing is enough to empty it, because the next add creates a new
         ' one.
-        g_projekt.Stückliste = Nothing
+        g_projekt.StueckListe = Nothing
 
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 

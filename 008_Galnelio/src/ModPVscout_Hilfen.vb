@@ -136,16 +136,6 @@ Partial Public Module ModPVscout
         End Get
     End Property
 
-    ''' <summary>
-    ''' A cell of the module import file (Galnelio/ModPVscout.vb) as a number, read as CDbl reads the
-    ''' file's other cells (the set culture); p_Standard where the cell is empty or holds no number.
-    ''' </summary>
-    Private Function ZuDecimal(ByVal p_Text As String, ByVal p_Standard As Decimal) As Decimal
-        Dim wert As Decimal
-        If Decimal.TryParse(p_Text, wert) Then Return wert
-        Return p_Standard
-    End Function
-
     ''' <summary>A roof of the project by its number, Nothing if there is none.</summary>
     Private Function sucheDach(ByVal p_DachID As Integer) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return Nothing

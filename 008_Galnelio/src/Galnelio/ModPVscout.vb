@@ -174,16 +174,16 @@ Partial Public Module ModPVscout
 
                         pvmmod.Typ_AnschlusskabelStecker = Anschluss.UNBEKANNT
 
-                        pvmmod.Rahmenhoehe_mm = ZuDecimal(sCellArray(9), Decimal.Zero)
-                        pvmmod.Laenge_mm = ZuDecimal(sCellArray(10), Decimal.Zero)
-                        pvmmod.Breite_mm = ZuDecimal(sCellArray(11), Decimal.Zero)
-                        pvmmod.Gewicht_kg = ZuDecimal(sCellArray(12), Decimal.Zero)
-                        pvmmod.Toleranz_Minus = ZuDecimal(sCellArray(13), Decimal.Zero)
-                        pvmmod.Tollleranz = ZuDecimal(sCellArray(14), Decimal.Zero)
-                        pvmmod.VocSTC = ZuDecimal(sCellArray(15), Decimal.Zero)
-                        pvmmod.VmppSTC = ZuDecimal(sCellArray(16), Decimal.Zero)
-                        pvmmod.ImppSTC = ZuDecimal(sCellArray(17), Decimal.Zero)
-                        pvmmod.IkurzSTC = ZuDecimal(sCellArray(18), Decimal.Zero)
+                        pvmmod.Rahmenhoehe_mm = TextZuDecimal(sCellArray(9), Decimal.Zero)
+                        pvmmod.Laenge_mm = TextZuDecimal(sCellArray(10), Decimal.Zero)
+                        pvmmod.Breite_mm = TextZuDecimal(sCellArray(11), Decimal.Zero)
+                        pvmmod.Gewicht_kg = TextZuDecimal(sCellArray(12), Decimal.Zero)
+                        pvmmod.Toleranz_Minus = TextZuDecimal(sCellArray(13), Decimal.Zero)
+                        pvmmod.Tollleranz = TextZuDecimal(sCellArray(14), Decimal.Zero)
+                        pvmmod.VocSTC = TextZuDecimal(sCellArray(15), Decimal.Zero)
+                        pvmmod.VmppSTC = TextZuDecimal(sCellArray(16), Decimal.Zero)
+                        pvmmod.ImppSTC = TextZuDecimal(sCellArray(17), Decimal.Zero)
+                        pvmmod.IkurzSTC = TextZuDecimal(sCellArray(18), Decimal.Zero)
 
                         ' fehlenden Stromwert durch den vorhandenen ersetzen
                         If pvmmod.IkurzSTC = 0 Then
@@ -192,8 +192,8 @@ Partial Public Module ModPVscout
                             pvmmod.ImppSTC = pvmmod.IkurzSTC
                         End If
 
-                        pvmmod.VocNOCT = ZuDecimal(sCellArray(20), Decimal.Zero)
-                        pvmmod.VmppNOCT = ZuDecimal(sCellArray(19), Decimal.Zero)
+                        pvmmod.VocNOCT = TextZuDecimal(sCellArray(20), Decimal.Zero)
+                        pvmmod.VmppNOCT = TextZuDecimal(sCellArray(19), Decimal.Zero)
 
                         ' fehlenden Spannungswert durch den vorhandenen ersetzen
                         If pvmmod.VocNOCT = 0 Then
@@ -202,8 +202,8 @@ Partial Public Module ModPVscout
                             pvmmod.VmppNOCT = pvmmod.VocNOCT
                         End If
 
-                        pvmmod.ImppNOCT = ZuDecimal(sCellArray(21), Decimal.Zero)
-                        pvmmod.IkurzNOCT = ZuDecimal(sCellArray(22), Decimal.Zero)
+                        pvmmod.ImppNOCT = TextZuDecimal(sCellArray(21), Decimal.Zero)
+                        pvmmod.IkurzNOCT = TextZuDecimal(sCellArray(22), Decimal.Zero)
 
                         ' A row rejected by this check goes to the error log and is not added to
                         ' the list, but iZaehlerFehler has already been taken, so it is not part
@@ -213,7 +213,7 @@ Partial Public Module ModPVscout
                             sLineDetection &= ""
                         End If
 
-                        pvmmod.Wirkungsgrad = ZuDecimal(sCellArray(23), Decimal.Zero)
+                        pvmmod.Wirkungsgrad = TextZuDecimal(sCellArray(23), Decimal.Zero)
 
                         ' Nennleistung
                         If sCellArray(23) <> String.Empty AndAlso sCellArray(23) <> "" AndAlso sCellArray(24) <> String.Empty AndAlso sCellArray(24) <> "" AndAlso CDbl(sCellArray(24)) <> 1 Then
@@ -231,7 +231,7 @@ Partial Public Module ModPVscout
 
                         ' The coefficient in column 27 is a percentage of the STC power currently
                         ' on pvmmod; for example, -0.4 with 250 gives -1.0.
-                        pvmmod.Temperaturkoeffizient = ZuDecimal(sCellArray(27), Decimal.Zero) / 100D * pvmmod.PmppSTC
+                        pvmmod.Temperaturkoeffizient = TextZuDecimal(sCellArray(27), Decimal.Zero) / 100D * pvmmod.PmppSTC
                         pvmmod.Temperaturkoeffizient_lastaenderung = sCellArray(28)
 
                         If sCellArray(29) = "" OrElse sCellArray(29) = String.Empty Then
@@ -240,17 +240,17 @@ Partial Public Module ModPVscout
                             pvmmod.Temperaturkoeffizient_spannungsaenderung = sCellArray(29)
                         End If
 
-                        pvmmod.Mechanische_Belastbarkeit = ZuDecimal(sCellArray(30), Decimal.Zero)
-                        pvmmod.Windlast = ZuDecimal(sCellArray(31), Decimal.Zero)
-                        pvmmod.Schneelast = ZuDecimal(sCellArray(32), Decimal.Zero)
-                        pvmmod.Max_Systemspannung = ZuDecimal(sCellArray(33), Decimal.Zero)
-                        pvmmod.Max_Rueckstrom = ZuDecimal(sCellArray(34), Decimal.Zero)
-                        pvmmod.Kabellaenge_Plus = ZuDecimal(sCellArray(35), Decimal.Zero)
-                        pvmmod.Kabellaenge_Minus = ZuDecimal(sCellArray(36), Decimal.Zero)
-                        pvmmod.NOCT = ZuDecimal(sCellArray(37), Decimal.Zero)
+                        pvmmod.Mechanische_Belastbarkeit = TextZuDecimal(sCellArray(30), Decimal.Zero)
+                        pvmmod.Windlast = TextZuDecimal(sCellArray(31), Decimal.Zero)
+                        pvmmod.Schneelast = TextZuDecimal(sCellArray(32), Decimal.Zero)
+                        pvmmod.Max_Systemspannung = TextZuDecimal(sCellArray(33), Decimal.Zero)
+                        pvmmod.Max_Rueckstrom = TextZuDecimal(sCellArray(34), Decimal.Zero)
+                        pvmmod.Kabellaenge_Plus = TextZuDecimal(sCellArray(35), Decimal.Zero)
+                        pvmmod.Kabellaenge_Minus = TextZuDecimal(sCellArray(36), Decimal.Zero)
+                        pvmmod.NOCT = TextZuDecimal(sCellArray(37), Decimal.Zero)
                         ' The percentage in column 39 is scaled to the reference power over the
                         ' warranty years; for example, 0.5 % of 250 over 25 years gives 31.25.
-                        pvmmod.Degradation_absolut = ZuDecimal(sCellArray(39), Decimal.Zero) / 100D * pvmmod.Leistung_Bezug * pvmmod.Garantiejahre
+                        pvmmod.Degradation_absolut = TextZuDecimal(sCellArray(39), Decimal.Zero) / 100D * pvmmod.Leistung_Bezug * pvmmod.Garantiejahre
                     End If
 
                     ' Rejected rows are collected for the error log; only valid rows reach the
