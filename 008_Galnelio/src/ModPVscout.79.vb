@@ -163,11 +163,11 @@ Partial Module ModPVscout
     End Function
 
     Friend Sub ParameterAlbedoSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Double)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Albedo = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Albedo = p_Wert
     End Sub
 
     Friend Sub ParameterAusrichtungSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Double)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Ausrichtung = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Ausrichtung = p_Wert
     End Sub
 
     Friend Function ErtragRohdatenHNN(ByVal p_Rohdaten As Object) As Double
@@ -175,11 +175,11 @@ Partial Module ModPVscout
     End Function
 
     Friend Sub ParameterHoeheUeberNormalNullSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Double)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).HoeheUeberNormalNull = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).HoeheUeberNormalNull = p_Wert
     End Sub
 
     Friend Sub ParameterNeigungSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Double)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Neigung = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Neigung = p_Wert
     End Sub
 
     ''' <summary>
@@ -191,7 +191,7 @@ Partial Module ModPVscout
     End Function
 
     Friend Sub ParameterTemperaturzoneSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Integer)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Temperaturzone = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Temperaturzone = p_Wert
     End Sub
 
     ''' <summary>
@@ -210,11 +210,11 @@ Partial Module ModPVscout
     ''' The value must already be a Truebungszone object, not a zone number.
     ''' </summary>
     Friend Sub ParameterTruebungszoneSetzen(ByVal p_Parameter As Object, ByVal p_Zone As Object)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Truebungszone = DirectCast(p_Zone, Galnelio.WetterdatenSynthese.Truebungszone)
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Truebungszone = DirectCast(p_Zone, Galnelio.WetterdatenSynthese.Truebungszone)
     End Sub
 
     Friend Function ParameterTruebungszone(ByVal p_Parameter As Object) As Object
-        Return DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Truebungszone
+        Return DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Truebungszone
     End Function
 
     Friend Function ErtragRohdatenZeitzone(ByVal p_Rohdaten As Object) As Object
@@ -222,11 +222,11 @@ Partial Module ModPVscout
     End Function
 
     Friend Sub ParameterZeitzoneSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Double)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Zeitzone = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Zeitzone = p_Wert
     End Sub
 
     Friend Sub ParameterZufallszahleninitialisierungSetzen(ByVal p_Parameter As Object, ByVal p_Wert As Integer)
-        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.IParameter).Zufallszahleninitialisierung = p_Wert
+        DirectCast(p_Parameter, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter).Zufallszahleninitialisierung = p_Wert
     End Sub
 
     Friend Function PVModuleGleich(ByVal p_Erstes As Object, ByVal p_Zweites As Object) As Boolean
