@@ -42,8 +42,8 @@ Partial Friend Module ModDatenbankGarleRen
             Dim einModul As PVModul = CType(key, PVModul)
             ' A number is added only if it is not already in the list, so numbers already in the
             ' fixed entries are not added twice.
-            If (Not betreffendePVScoutModuleMitSolCal.Contains(getArtikelNummer(einModul))) Then
-                betreffendePVScoutModuleMitSolCal.Add(getArtikelNummer(einModul))
+            If (Not betreffendePVScoutModuleMitSolCal.Contains(einModul.getArtikelnummer())) Then
+                betreffendePVScoutModuleMitSolCal.Add(einModul.getArtikelnummer())
             End If
         Next
 
@@ -51,7 +51,7 @@ Partial Friend Module ModDatenbankGarleRen
         ' Rows follow the database order, not the list order; every database module whose number
         ' is in the list gets its own row.
         For Each pvMod As PVModul In solcalModule
-            If (betreffendePVScoutModuleMitSolCal.Contains(getArtikelNummer(pvMod))) Then
+            If (betreffendePVScoutModuleMitSolCal.Contains(pvMod.getArtikelnummer())) Then
                 betreffendeSolcalModule.Add(pvMod)
             End If
         Next
