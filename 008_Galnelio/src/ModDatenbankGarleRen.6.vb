@@ -331,19 +331,19 @@ Partial Friend Module ModDatenbankGarleRen
         ' Two fixed articles are added after the file has been read. Because of the ContainsKey
         ' check, a file row with the same article number takes precedence.
         artikel = New Artikel
-        artikel.Bezeichnung = New ArtikelText("[S410666]", "[S410690]", "[S410666]", "[S410732]", "[S410690]", "[S410690]")
+        artikel.Beschreibung1 = New ArtikelText("[S410666]", "[S410690]", "[S410666]", "[S410732]", "[S410690]", "[S410690]")
         artikel.ArtikelNr = "[S410768]"
         artikel.Hersteller = Hersteller
-        artikel.Unit = Unit.STUECK
+        artikel.Einheit = Unit.STUECK
         If Not listeSonstige.ContainsKey(artikel.ArtikelNr) Then
             listeSonstige.Add(artikel.ArtikelNr, artikel)
         End If
 
         artikel = New Artikel
-        artikel.Bezeichnung = New ArtikelText("[S410782]", "[S410844]", "[S410886]", "[S410900]", "[S410942]", "[S410942]")
+        artikel.Beschreibung1 = New ArtikelText("[S410782]", "[S410844]", "[S410886]", "[S410900]", "[S410942]", "[S410942]")
         artikel.ArtikelNr = "[S410966]"
         artikel.Hersteller = Hersteller
-        artikel.Unit = Unit.STUECK
+        artikel.Einheit = Unit.STUECK
         If Not listeSonstige.ContainsKey(artikel.ArtikelNr) Then
             listeSonstige.Add(artikel.ArtikelNr, artikel)
         End If

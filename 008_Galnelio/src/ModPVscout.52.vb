@@ -144,8 +144,8 @@ Partial Public Module ModPVscout
         spaltenTitel = p_TextKex
 
         If spaltenTitel = "BEZEICHNUNG" Then
-            If p_item.artikel.Bezeichnung.IndexOf("BEZEICHNUNG_MARKER") = -1 Then
-                p_txt = sepFuegeAnStringAn(p_txt, bereinigeText(p_item.artikel.Bezeichnung), p_sep)
+            If p_item.artikel.getBeschreibung1().IndexOf("BEZEICHNUNG_MARKER") = -1 Then
+                p_txt = sepFuegeAnStringAn(p_txt, bereinigeText(p_item.artikel.getBeschreibung1()), p_sep)
             Else
                 p_txt = sepFuegeAnStringAn(p_txt, getLangText("BEZEICHNUNG_ERSATZ"), p_sep)
             End If
