@@ -110,12 +110,12 @@ Namespace Global
                     ' Wert is in millimetres, so the minimum is scaled up before subtracting and
                     ' the result is divided back to metres, e.g. 12500 mm with minimum 10 m gives
                     ' 2.5 m.
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.PositionInMM.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.PositionInMM.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
                     ' Corner order is start, then +X size, then -Y size, then back at the start X.
                     ' All modules share the same size.
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
-                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.Wert.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.Wert.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.PositionInMM.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.PositionInMM.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.PositionInMM.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000 + GetAusrichtungZuNullpunktX_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000, (m_Modul.PositionInMM.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
+                    l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.PositionInMM.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.PositionInMM.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
 
                     Dim l_PVModul As New Galnelio.Dachzeichnung.Data.PVModul
                     l_PVModul.Index = l_IndexPVModul
