@@ -10,6 +10,15 @@ Partial Module ModDatenbankGarleRen
     Friend Const c_PVScoutMissingValue As String = "c_PVScoutMissingValue"
 
     ''' <summary>
+    ''' The type texts a flashing built in place of a missing database entry is named with
+    ''' (getDatabaseSeitenBlecheObenWelvotia): text keys, each holding its own name.
+    ''' </summary>
+    Private Const BL_Obenblech As String = "BL_Obenblech"
+    Private Const BL_Endblech As String = "BL_Endblech"
+    Private Const BL_Firstblech As String = "BL_Firstblech"
+    Private Const BL_Dichthand As String = "BL_Dichthand"
+
+    ''' <summary>
     ''' Whether a bracket of the database is current, that is still available (istVerfuegbar), so that
     ''' the lookup never hands out a discontinued one.
     ''' </summary>
