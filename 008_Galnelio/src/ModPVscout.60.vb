@@ -148,7 +148,7 @@ Partial Module ModPVscout
         Dim p0_sprache As String
         'Eulapfad zur aktuellen Sprache holen
 
-        p0_sprache = Language.Provider.CurrentLanguage.ToString()
+        p0_sprache = Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
 
         p_Dateiname = getPfadEulaMitDateiName(p0_sprache)
 
