@@ -15,6 +15,13 @@ Module ModDatenbankRALLATIX
     Private Database_RALLATIXUnterkonstruktion As List(Of RALLATIX.Artikel.Unterkonstruktion)
     Private Database_RALLATIXSchienentyp As List(Of RALLATIX.Typ.Schienentyp)
 
+    ''' <summary>
+    ''' Article keys of the cross connectors (getArtNrKreuzverbinder), each holding its own name.
+    ''' </summary>
+    Public Const NUF390602 As String = "NUF390602"
+    Public Const NUF400684 As String = "NUF400684"
+    Public Const NUF400685 As String = "NUF400685"
+
 #Region "getDatabase"
 
     ''' <summary>
