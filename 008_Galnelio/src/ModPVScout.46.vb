@@ -63,7 +63,7 @@ Partial Public Module ModPVscout
                 Projekt.setSelectetAuslegung(g_projekt, Nothing)
 
                 StatusMonitor.EventHandling.resetStatusMonitorSub(up(), StatusMonitor.Message.DUMMY.Channel)
-                addMsg(up(), New StatusMonitor.Objekt(SprachDictionary.getInstance().getString(320472), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
+                addMsg(up(), New StatusMonitor.Objekt(getLangTextById(320472), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
             End If
 
             ' Built before the check so the same message can be shown on failure or removed on
