@@ -332,7 +332,7 @@ Partial Public Module ModPVscout
 
 
    Private Sub g_dlgMain_testeEigeneSeiten(ByVal sender As Object, ByVal e As Object, ByRef p_tester As Boolean)
-      p_tester = appEigeneSeiten()
+      p_tester = EigeneSeitenAktiviert()
    End Sub
 
    Private Sub g_dlgMain_testeIpadImport(ByVal sender As Object, ByVal e As Object, ByRef p_tester As Boolean)
