@@ -272,7 +272,7 @@ Partial Module ModDatenbankGarleRen
         Dim empfaenger_item As FremdKunde = Nothing
         ' Returns Nothing when no customer name matches.
         For Each empfaenger_item In getDatabaseKundenMitEigenenArtikelNummernWelvotia()
-            If empfaenger_item.FremdKundeName = p_name Then
+            If empfaenger_item.NameKunde = p_name Then
                 Return empfaenger_item
             End If
         Next

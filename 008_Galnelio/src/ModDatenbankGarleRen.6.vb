@@ -150,7 +150,7 @@ Partial Friend Module ModDatenbankGarleRen
             ' classification. A row whose article is later dropped or skipped as a duplicate still
             ' gets a reference in the customer file.
             referenz = New Tuple(Of String, String)(ReferenzArtNr, ArtNr)
-            If fremdKunde.Name <> "" Then
+            If fremdKunde.NameKunde <> "" Then
                 gefunden = False
                 For Each kunde In fremdKundenZeilen.Keys
                     If kunde.Equals(fremdKunde) Then
@@ -384,7 +384,7 @@ Partial Friend Module ModDatenbankGarleRen
         ' number pairs in row order.
         If Not p_nurArtikel Then
             For Each kv In fremdKundenZeilen
-                alle_Zeilen_schreiben(getExportDateiname(kv.Key.Dateiname), kv.Value)
+                alle_Zeilen_schreiben(getExportDateiname(kv.Key.DateiNameArtikelkonvert), kv.Value)
             Next
         End If
 
