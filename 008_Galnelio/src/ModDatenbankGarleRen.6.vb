@@ -150,7 +150,7 @@ Partial Friend Module ModDatenbankGarleRen
             ' classification. A row whose article is later dropped or skipped as a duplicate still
             ' gets a reference in the customer file.
             referenz = New Tuple(Of String, String)(ReferenzArtNr, ArtNr)
-            If fremdKunde.Name <> "" Then
+            If fremdKunde.NameKunde <> "" Then
                 gefunden = False
                 For Each kunde In fremdKundenZeilen.Keys
                     If kunde.Equals(fremdKunde) Then
@@ -331,19 +331,19 @@ Partial Friend Module ModDatenbankGarleRen
         ' Two fixed articles are added after the file has been read. Because of the ContainsKey
         ' check, a file row with the same article number takes precedence.
         artikel = New Artikel
-        artikel.Bezeichnung = New ArtikelText("[S410666]", "[S410690]", "[S410666]", "[S410732]", "[S410690]", "[S410690]")
+        artikel.Beschreibung1 = New ArtikelText("[S410666]", "[S410690]", "[S410666]", "[S410732]", "[S410690]", "[S410690]")
         artikel.ArtikelNr = "[S410768]"
         artikel.Hersteller = Hersteller
-        artikel.Unit = Unit.STUECK
+        artikel.Einheit = Unit.STUECK
         If Not listeSonstige.ContainsKey(artikel.ArtikelNr) Then
             listeSonstige.Add(artikel.ArtikelNr, artikel)
         End If
 
         artikel = New Artikel
-        artikel.Bezeichnung = New ArtikelText("[S410782]", "[S410844]", "[S410886]", "[S410900]", "[S410942]", "[S410942]")
+        artikel.Beschreibung1 = New ArtikelText("[S410782]", "[S410844]", "[S410886]", "[S410900]", "[S410942]", "[S410942]")
         artikel.ArtikelNr = "[S410966]"
         artikel.Hersteller = Hersteller
-        artikel.Unit = Unit.STUECK
+        artikel.Einheit = Unit.STUECK
         If Not listeSonstige.ContainsKey(artikel.ArtikelNr) Then
             listeSonstige.Add(artikel.ArtikelNr, artikel)
         End If
@@ -384,7 +384,7 @@ Partial Friend Module ModDatenbankGarleRen
         ' number pairs in row order.
         If Not p_nurArtikel Then
             For Each kv In fremdKundenZeilen
-                alle_Zeilen_schreiben(getExportDateiname(kv.Key.Dateiname), kv.Value)
+                alle_Zeilen_schreiben(getExportDateiname(kv.Key.DateiNameArtikelkonvert), kv.Value)
             Next
         End If
 
