@@ -31,7 +31,7 @@ Partial Public Class UserMainFrame
             ' In the storage-optimised mode no page is created at all.
             If m_speicherOptimiert Then Exit Sub
 
-            userStandort1 = New UserStandort
+            userStandort1 = New Global.UserStandort
             setzeStandardWerte(userStandort1, "")
             Me.Controls.Add(userStandort1)
             Me.add("", userStandort1)
@@ -39,18 +39,18 @@ Partial Public Class UserMainFrame
             ' The consumption page exists only when that feature is active, so code using
             ' userVerbrauch1 must allow for Nothing.
             If ModStyleVerwaltung.VerbrauchAktiv() Then
-                userVerbrauch1 = New UserVerbrauch
+                userVerbrauch1 = New Global.UserVerbrauch
                 setzeStandardWerte(userVerbrauch1, "")
                 Me.Controls.Add(userVerbrauch1)
                 Me.add("", userVerbrauch1)
             End If
 
-            userKundendaten1 = New UserKundendaten
+            userKundendaten1 = New Global.UserKundendaten
             setzeStandardWerte(userKundendaten1, "userKundendaten1")
             Me.Controls.Add(userKundendaten1)
             Me.add("userKundendaten1", userKundendaten1)
 
-            userProjektdaten1 = New UserProjektdaten
+            userProjektdaten1 = New Global.UserProjektdaten
             setzeStandardWerte(userProjektdaten1, "userProjektdaten1")
             Me.Controls.Add(userProjektdaten1)
             Me.add("userProjektdaten1", userProjektdaten1)
@@ -255,10 +255,10 @@ Partial Public Class UserMainFrame
 #Region "Berechnung"
     Public menuUserDachzeichnung As GUI.PVGenerator.UserMenuDachzeichnung
     Public menuUserStrangverschaltung As GUI.Auslegung.UserMenuStrangverschaltung
-    Private userKundendaten1 As UserKundendaten
-    Private userProjektdaten1 As UserProjektdaten
-    Private userVerbrauch1 As UserVerbrauch
-    Private userStandort1 As UserStandort
+    Private userKundendaten1 As Global.UserKundendaten
+    Private userProjektdaten1 As Global.UserProjektdaten
+    Private userVerbrauch1 As Global.UserVerbrauch
+    Private userStandort1 As Global.UserStandort
     Private userVorschlagWRAuslegung1 As GUI.Auslegung.UserAuslegung
     Private userVorschlagWRAuslegungMitAkku2 As GUI.PVSpeicher.UserPVSpeicherErgebnis
     Private userVorschlagWRAuslegungAlternative1 As GUI.Auslegung.UserAuslegungAlternative
