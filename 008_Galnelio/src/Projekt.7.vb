@@ -186,7 +186,7 @@ Partial Public Class Projekt
         Dim aktBOM As Galnelio.Stueckliste.BillOfMaterials = Nothing
         Try
 
-            aktBOM = TryCast(m_stueckListenListe.getBOM(p_DachID, p_FeldID), Stueckliste.BillOfMaterials)
+            aktBOM = TryCast(m_stueckListenListe.getStueckliste(p_DachID, p_FeldID), Stueckliste.BillOfMaterials)
 
         Catch ex As Exception
 
@@ -205,7 +205,7 @@ Partial Public Class Projekt
         Dim aktUmsetzungDatum As DateTime = DateTime.Now
         ' Without header data, or with a date type not listed below, the current time is used.
         If Me.Projektdaten IsNot Nothing Then
-            Select Case CType(CType(Me, [Interface].Projekt.IModel).getTypDesDatumsFuerDruck, Typ.ArtenVonDatum)
+            Select Case Me.DruckeTypDatumFuerAusdrucke
                 Case Typ.ArtenVonDatum.CHANGE
                     ' Year 1 is the DateTime default, meaning the date was never set. In that case
                     ' the current time stays in place.
@@ -240,7 +240,7 @@ Partial Public Class Projekt
         ' Marks every module on every roof as unconnected (flag True).
         For Each dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung In DaecherListe
             For Each pvModul As Galnelio.Dachzeichnung.Data.PVModul In dachzeichnung.ListePVModule
-                pvModul.setUnverschaltet(True)
+                pvModul.IstVerschaltet = False
             Next
         Next
 

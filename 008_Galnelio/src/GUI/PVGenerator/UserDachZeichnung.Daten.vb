@@ -20,11 +20,6 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
-    ''' <summary>Merkt im Projekt, dass es seit dem letzten Speichern geändert wurde (Module in der Zeichnung gesetzt oder entfernt).</summary>
-    Private Sub setzeProjektGeaendert()
-        Global.ModPVscout.g_projekt.Geaendert = True
-    End Sub
-
     ''' <summary>So viele Schritte halten die Listen zum Rückgängigmachen und Wiederholen höchstens (Verlauf.MaxSchritte).</summary>
     Private ReadOnly Property CMaxZurueckSchritte As Integer
         Get
@@ -49,6 +44,11 @@ Partial Class UserDachZeichnung
     ''' <summary>Stellt das Dach so her, wie der Verlaufsschritt es gespeichert hat.</summary>
     Private Sub ladeVerlauf(ByVal p_Verlauf As Galnelio.Dachzeichnung.Data.Verlauf)
         Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
+    End Sub
+
+    ''' <summary>Zeichnet das Dach neu, nachdem das Gestellsystem berechnet wurde.</summary>
+    Private Sub aktualisiereDarstellung()
+        Me.Roof1.Refresh()
     End Sub
 
 End Class

@@ -156,6 +156,29 @@ Namespace Galnelio.Auslegung
             Return DCOptimierer
         End Function
 
+        ''' <summary>Das Modul der Verschaltung (wie setWechselrichter den Wechselrichter).</summary>
+        Public Sub setModul(ByVal p_Modul As Galnelio.Artikel.PVModul)
+            PVModul = p_Modul
+        End Sub
+
+        ''' <summary>Die Verschaltung rechnet mit einem angepassten Leistungsfaktor (cos phi unter 1).</summary>
+        Public ReadOnly Property CosPhiAngepasst As Boolean
+            Get
+                Return VerschaltungsLeistungsfaktor_cosPhi < 1D
+            End Get
+        End Property
+
+        ''' <summary>Der Hersteller des PV-Moduls der Verschaltung (leer ohne Modul).</summary>
+        Public Function getHersteller() As String
+            If PVModul Is Nothing Then Return String.Empty
+            Return PVModul.Hersteller
+        End Function
+
+        ''' <summary>Die DC-Freischalter-Stufe der Verschaltung (Nothing ohne Freischalter).</summary>
+        Public Function getFirstFreischalter() As Galnelio.Auslegung.Stufe.Freischalter
+            Return DCFreischalterStufe
+        End Function
+
     End Class
 
 End Namespace

@@ -45,7 +45,7 @@ Partial Public Class UserMainFrame
                 Me.add("", userVerbrauch1)
             End If
 
-            userKundendaten1 = New Global.UserKundendaten
+            userKundendaten1 = New UserKundendaten
             setzeStandardWerte(userKundendaten1, "userKundendaten1")
             Me.Controls.Add(userKundendaten1)
             Me.add("userKundendaten1", userKundendaten1)
@@ -255,7 +255,7 @@ Partial Public Class UserMainFrame
 #Region "Berechnung"
     Public menuUserDachzeichnung As GUI.PVGenerator.UserMenuDachzeichnung
     Public menuUserStrangverschaltung As GUI.Auslegung.UserMenuStrangverschaltung
-    Private userKundendaten1 As Global.UserKundendaten
+    Private userKundendaten1 As UserKundendaten
     Private userProjektdaten1 As Global.UserProjektdaten
     Private userVerbrauch1 As Global.UserVerbrauch
     Private userStandort1 As Global.UserStandort
