@@ -40,6 +40,45 @@ Namespace Galnelio.Controls
             Return Me.Items.Add(p_item)
         End Function
 
+        ''' <summary>Wählt den Eintrag, der dem Wert p_wert (einer Auswahl wie Galnelio.Typ.Entscheidung) gleicht.</summary>
+        Public Sub setSelected(ByVal p_wert As Galnelio.Typ.Base)
+            Me.SelectedItem = p_wert
+        End Sub
+
+        ''' <summary>Der gewählte Eintrag als Wert (Nothing, wenn keiner gewählt oder er kein solcher Wert ist).</summary>
+        Public Function getSelected() As Galnelio.Typ.Base
+            Return TryCast(Me.SelectedItem, Galnelio.Typ.Base)
+        End Function
+
+        ''' <summary>Der gewählte Eintrag: lesen gibt ihn, setzen wählt den Eintrag, der dem Wert gleicht.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property currentValue As Object
+            Get
+                Return Me.SelectedItem
+            End Get
+            Set(ByVal value As Object)
+                Me.SelectedItem = value
+            End Set
+        End Property
+
+        ''' <summary>Der gewählte Eintrag (die Daten der gewählten Zeile).</summary>
+        Public Function GetData() As Object
+            Return Me.SelectedItem
+        End Function
+
+        ''' <summary>Der gewählte Eintrag.</summary>
+        Public Function GetItem() As Object
+            Return Me.SelectedItem
+        End Function
+
+        ''' <summary>Die Zeilen (Einträge) der Liste, zum Leeren und Füllen.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public ReadOnly Property Rows As System.Windows.Forms.ComboBox.ObjectCollection
+            Get
+                Return Me.Items
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -110,6 +110,14 @@ Namespace Galnelio.Controls
             Me.RemoveAllEmbeddedControls()
         End Sub
 
+        ''' <summary>Schaltet die Liste ein oder aus; mit p_neuZeichnen wird sie gleich neu gezeichnet (wie ButtonLanguage.setEnabled).</summary>
+        Public Sub setEnabled(ByVal p_enabled As Boolean, ByVal p_neuZeichnen As Boolean)
+            Me.Enabled = p_enabled
+            If p_neuZeichnen Then
+                Me.Invalidate()
+            End If
+        End Sub
+
     End Class
 
 End Namespace
