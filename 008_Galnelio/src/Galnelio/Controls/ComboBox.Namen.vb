@@ -24,6 +24,19 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der gewählte Eintrag (die Daten der gewählten Zeile).</summary>
+        Public Function GetData() As Object
+            Return Me.SelectedItem
+        End Function
+
+        ''' <summary>Die Zeilen (Einträge) der Liste, zum Leeren und Füllen.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public ReadOnly Property Rows As System.Windows.Forms.ComboBox.ObjectCollection
+            Get
+                Return Me.Items
+            End Get
+        End Property
+
     End Class
 
 End Namespace
