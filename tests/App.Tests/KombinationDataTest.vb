@@ -112,4 +112,24 @@ Public Class KombinationDataTest
         Assert.Equal(0.0, New Kombination.Data().getPerformanceRatio_Prozent())
     End Sub
 
+    ''' <summary>
+    ''' Entgruppieren hebt das Zusammenfassen auf: 3, 1, 0, 0 wird wieder 1, 1, 1, 1; die Summen bleiben
+    ''' (68 Module wie oben).
+    ''' </summary>
+    <Fact>
+    Public Sub EntgruppierenZaehltJedeVerschaltungWiederEinmal()
+        Dim kombi As New Kombination.Data()
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-B", 3000D, 1), 1, 8), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        kombi.gruppieren()
+
+        kombi.entgruppieren()
+
+        Assert.False(kombi.isgruppiert())
+        Assert.Equal(New Integer() {1, 1, 1, 1}, kombi.m_listVerschaltungenWieOft.ToArray())
+        Assert.Equal(68, kombi.getAnzahlPVModule(True))
+    End Sub
+
 End Class

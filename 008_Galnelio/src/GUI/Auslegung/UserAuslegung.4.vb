@@ -194,24 +194,24 @@ p_kombination, -1)
 
                     ' A UserVerkabelung toggles its own combination and repaints itself; any other
                     ' view toggles the list entry at m_index and repaints its main frame.
-                    If IstAuslegungGruppiert(TryCast(Me, UserVerkabelung).m_Kombination) Then
-                        AuslegungEntgruppieren(TryCast(Me, UserVerkabelung).m_Kombination)
+                    If TryCast(Me, UserVerkabelung).m_Kombination.isgruppiert() Then
+                        TryCast(Me, UserVerkabelung).m_Kombination.entgruppieren()
                     Else
-                        AuslegungGruppieren(TryCast(Me, UserVerkabelung).m_Kombination)
+                        TryCast(Me, UserVerkabelung).m_Kombination.gruppieren()
                     End If
 
-                    active = IstAuslegungGruppiert(TryCast(Me, UserVerkabelung).m_Kombination)
+                    active = TryCast(Me, UserVerkabelung).m_Kombination.isgruppiert()
                     ctl = Me
 
                 Case Else
 
-                    If IstAuslegungGruppiert(m_KombinationsList(m_index)) Then
-                        AuslegungEntgruppieren(m_KombinationsList(m_index))
+                    If m_KombinationsList(m_index).isgruppiert() Then
+                        m_KombinationsList(m_index).entgruppieren()
                     Else
-                        AuslegungGruppieren(m_KombinationsList(m_index))
+                        m_KombinationsList(m_index).gruppieren()
                     End If
 
-                    active = IstAuslegungGruppiert(m_KombinationsList(m_index))
+                    active = m_KombinationsList(m_index).isgruppiert()
 
                     ctl = GetUserMainFrame(Me)
 

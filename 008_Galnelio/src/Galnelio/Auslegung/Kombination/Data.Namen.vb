@@ -61,6 +61,17 @@ Namespace Galnelio.Auslegung.Kombination
             End Get
         End Property
 
+        ''' <summary>
+        ''' Hebt das Zusammenfassen auf: jede Verschaltung zählt wieder einmal (die Ausgangslage von
+        ''' gruppieren). Beispiel 3, 1, 0, 0 wird 1, 1, 1, 1.
+        ''' </summary>
+        Public Sub entgruppieren()
+            m_listVerschaltungenWieOft = New List(Of Integer)
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                m_listVerschaltungenWieOft.Add(1)
+            Next
+        End Sub
+
     End Class
 
 End Namespace
