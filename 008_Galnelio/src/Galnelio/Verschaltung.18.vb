@@ -83,7 +83,7 @@ Partial Public Class Verschaltung
                 ' Strings per combiner box are rounded up. For example, 7 strings with divisor 2
                 ' give 4 per box.
                 m_AnzahlStraengeproModulverteiler = CInt(Math.Ceiling(m_AnzahlStraengeGesamt / m_Teiler))
-                m_ModulverteilerEbene1 = CType(SucheModulverteiler(m_AnzahlStraengeproModulverteiler, False, m_Verschaltung.Modul, 1), IModulverteiler)
+                m_ModulverteilerEbene1 = CType(ModPVscout.getModulverteilerAusDB(m_AnzahlStraengeproModulverteiler, False, m_Verschaltung.Modul, 1), IModulverteiler)
                 If m_ModulverteilerEbene1 IsNot Nothing Then
                     'Stränge auf die Tracker verteilen
                     For m_ZaehlerTracker = 0 To m_AnzahlMPPTracker - 1
@@ -199,7 +199,7 @@ Partial Public Class Verschaltung
                             If m_AnzahlStraenge > 0 Then
                                 ' No combiner box is searched for once all strings of this tracker
                                 ' are placed.
-                                m_ModulverteilerEbene2 = CType(SucheModulverteiler(m_AnzahlZusammengefassteStraengeEbene1, False, m_VerschaltungEbene1.Modul, 1), IModulverteiler)
+                                m_ModulverteilerEbene2 = CType(ModPVscout.getModulverteilerAusDB(m_AnzahlZusammengefassteStraengeEbene1, False, m_VerschaltungEbene1.Modul, 1), IModulverteiler)
                             Else
                                 m_ModulverteilerEbene2 = Nothing
                             End If
@@ -263,7 +263,7 @@ Partial Public Class Verschaltung
 
                 ' A single box type, sized for the largest group found, is used for every box of
                 ' the inverter.
-                m_ModulverteilerEbene3 = CType(SucheModulverteiler(m_MaxStraengeproModulverteiler, False, m_VerschaltungEbene1.Modul, 1), IModulverteiler)
+                m_ModulverteilerEbene3 = CType(ModPVscout.getModulverteilerAusDB(m_MaxStraengeproModulverteiler, False, m_VerschaltungEbene1.Modul, 1), IModulverteiler)
                 ' If a tracker found no grouping, its inputs got no entries. The count then falls
                 ' short and the wiring is discarded.
                 If m_VerschaltungEbene1.Anschlussklemmenliste.Count = DirectCast(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmenliste.Count Then

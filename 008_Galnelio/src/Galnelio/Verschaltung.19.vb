@@ -85,7 +85,7 @@ Partial Public Class Verschaltung
                 ' 2 inputs.
                 l_StraengeProEingang = CInt(Math.Ceiling(l_AnzahlStraenge / l_AnzahlGenutzteEingaenge))
                 l_AnzahlModulverteilerEingaenge = CInt(Math.Ceiling(l_StraengeProEingang / 2))
-                l_ModulverteilerZubehoer = CType(Artikel.Modulverteiler.Suche(l_AnzahlModulverteilerEingaenge, False, l_Verschaltung.Modul, 2), IModulverteiler)
+                l_ModulverteilerZubehoer = CType(ModPVscout.getModulverteilerAusDB(l_AnzahlModulverteilerEingaenge, False, l_Verschaltung.Modul, 2), IModulverteiler)
 
                 If l_ModulverteilerZubehoer IsNot Nothing Then
 
@@ -221,7 +221,7 @@ Partial Public Class Verschaltung
                             End If
 
                             If l_StraengeMppt > 0 Then
-                                l_ModulverteilerMppt = CType(Artikel.Modulverteiler.Suche(l_ModulverteilerEingaengeMppt, False, l_VerschaltungMppt.Modul, 2), IModulverteiler)
+                                l_ModulverteilerMppt = CType(ModPVscout.getModulverteilerAusDB(l_ModulverteilerEingaengeMppt, False, l_VerschaltungMppt.Modul, 2), IModulverteiler)
                             Else
                                 l_ModulverteilerMppt = Nothing
                             End If
@@ -282,7 +282,7 @@ Partial Public Class Verschaltung
                 l_VerschaltungMppt.YStecker = New Stufe.YStecker(CType(Artikel.Verbindung.Suche(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(Artikel.Verbindung.Suche(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), l_AnzahlYSteckerMppt)
                 ' One distributor article serves all trackers, sized for the largest distributor
                 ' input count seen.
-                l_ModulverteilerZubehoerMppt = CType(Artikel.Modulverteiler.Suche(l_MaxModulverteilerEingaenge, False, l_VerschaltungMppt.Modul, 2), IModulverteiler)
+                l_ModulverteilerZubehoerMppt = CType(ModPVscout.getModulverteilerAusDB(l_MaxModulverteilerEingaenge, False, l_VerschaltungMppt.Modul, 2), IModulverteiler)
 
                 ' Saved only if at least one input uses a distributor and at least one Y-connector
                 ' is needed.
