@@ -119,7 +119,7 @@ Partial Public Class Verschaltung
                 ' The connector lookups work on a clone rather than on the Verbindungssystem
                 ' shared with the source wiring.
                 anschlussYStrang1 = CType(VerschaltungWithVerbindungssytemYStrang1.Verbindungssystem.Clone(), Typ.Anschluss)
-                VerschaltungWithVerbindungssytemYStrang1.YStecker = New Stufe.YStecker(CType(anschlussYStrang1.GetVerbindung(Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(anschlussYStrang1.GetVerbindung(Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), intAnzahlYSteckerYStrang1)
+                VerschaltungWithVerbindungssytemYStrang1.YStecker = New Stufe.YStecker(CType(ModPVscout.getVerbindungAusDB(anschlussYStrang1, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(ModPVscout.getVerbindungAusDB(anschlussYStrang1, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), intAnzahlYSteckerYStrang1)
 
                 ' Y-Stecker ohne Stecker oder Buchse ist unbrauchbar
                 If VerschaltungWithVerbindungssytemYStrang1.YStecker IsNot Nothing _
@@ -253,8 +253,8 @@ Partial Public Class Verschaltung
                     anschlussYStrang2 = CType(VerschaltungWithVerbindungssytemYStrang2.Verbindungssystem.Clone(), Typ.Anschluss)
 
                     If intAnzahlYSteckerYStrang2 > 0 Then
-                        anschlussYStrang2.GetVerbindung(Typ.Stecker.ABZWEIGSTECKER)
-                        VerschaltungWithVerbindungssytemYStrang2.YStecker = New Stufe.YStecker(CType(anschlussYStrang2.GetVerbindung(Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(anschlussYStrang2.GetVerbindung(Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), intAnzahlYSteckerYStrang2)
+                        ModPVscout.getVerbindungAusDB(anschlussYStrang2, Typ.Stecker.ABZWEIGSTECKER)
+                        VerschaltungWithVerbindungssytemYStrang2.YStecker = New Stufe.YStecker(CType(ModPVscout.getVerbindungAusDB(anschlussYStrang2, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(ModPVscout.getVerbindungAusDB(anschlussYStrang2, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), intAnzahlYSteckerYStrang2)
                     Else
                         VerschaltungWithVerbindungssytemYStrang2.YStecker = Nothing
                     End If

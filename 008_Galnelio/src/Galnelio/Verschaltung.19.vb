@@ -129,7 +129,7 @@ Partial Public Class Verschaltung
 
             'Modulverteiler und Ystecker setzen
             l_AnschlussHinWr = l_Verschaltung.Modul.Anschluss
-            l_Verschaltung.YStecker = New Stufe.YStecker(CType(Artikel.Verbindung.Suche(l_AnschlussHinWr, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(Artikel.Verbindung.Suche(l_AnschlussHinWr, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), l_AnzahlYStecker)
+            l_Verschaltung.YStecker = New Stufe.YStecker(CType(ModPVscout.getVerbindungAusDB(l_AnschlussHinWr, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(ModPVscout.getVerbindungAusDB(l_AnschlussHinWr, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), l_AnzahlYStecker)
 
             ' Only layouts that need at least one Y-connector are saved, so one string per input
             ' never yields a result here. Both the plug and the socket must exist for the module's
@@ -279,7 +279,7 @@ Partial Public Class Verschaltung
 
                 'Modulverteiler und Ystecker setzen
                 l_AnschlussHinWrMppt = l_VerschaltungMppt.Modul.Anschluss
-                l_VerschaltungMppt.YStecker = New Stufe.YStecker(CType(Artikel.Verbindung.Suche(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(Artikel.Verbindung.Suche(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), l_AnzahlYSteckerMppt)
+                l_VerschaltungMppt.YStecker = New Stufe.YStecker(CType(ModPVscout.getVerbindungAusDB(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), CType(ModPVscout.getVerbindungAusDB(l_AnschlussHinWrMppt, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), l_AnzahlYSteckerMppt)
                 ' One distributor article serves all trackers, sized for the largest distributor
                 ' input count seen.
                 l_ModulverteilerZubehoerMppt = CType(ModPVscout.getModulverteilerAusDB(l_MaxModulverteilerEingaenge, False, l_VerschaltungMppt.Modul, 2), IModulverteiler)
