@@ -48,7 +48,7 @@ Partial Public Class Verschaltung
                 If Not Me.Anschlussklemmenliste(0) Is Nothing Then
                     ' Sized like the distributor case: cold module voltage times the modules on
                     ' terminal 0, hot module current times all strings.
-                    Dim dcFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
+                    Dim dcFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getDCFreischalterAusDB( _
                         CSng(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
                         CSng(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                         p_anzStrings, False, False), Global.PVscout.Artikel.Freischalter)
@@ -140,7 +140,7 @@ Partial Public Class Verschaltung
                                 ' Voltage uses module voltage at minimum temperature and current
                                 ' uses module current at maximum temperature, the highest value of
                                 ' each over the temperature range.
-                                Dim DCFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getGeeignetenFreischalter( _
+                                Dim DCFreischalter As Global.PVscout.Artikel.Freischalter = CType(ModPVscout.getDCFreischalterAusDB( _
                                     CSng(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * Me.Anschlussklemmenliste(0).AnzahlPVModule), _
                                     CSng(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * Me.Anschlussklemmenliste.AnzahlStrings), _
                                     i, False, True), Global.PVscout.Artikel.Freischalter)
