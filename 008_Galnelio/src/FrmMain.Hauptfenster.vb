@@ -481,6 +481,11 @@ Partial Public Class FrmMain
         Me.userAuswahlModultyp_Changed(sender, p_PVModul)
     End Sub
 
+    ''' <summary>Die Modulauswahl (FrmAuswahlModul) lässt ihre Liste füllen, gefiltert oder nicht, wie schreibeWerte.</summary>
+    Public Sub UpdateSelectedModule(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As FrmAuswahlModul.schreibeWerte)
+        Me.userAuswahlModultyp_WerteHolen(sender, p_Filter, New UserAuswahlModul.schreibeWerte(AddressOf func.Invoke))
+    End Sub
+
     ''' <summary>Der Filter der Modulauswahl wird im Projekt gespeichert, wie userAuswahlModultyp_speicherPVModuleFilterInProjekt.</summary>
     Public Sub EinstellungenSpeichern(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal p_liste As Galnelio.PVGenerator.FilterPVModulListe)
         Me.userAuswahlModultyp_speicherPVModuleFilterInProjekt(sender, p_Filter, p_liste)
@@ -574,6 +579,32 @@ Partial Public Class FrmMain
     Public Event Datenbank_Eigenschaften_Aendern_PVModule(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Event Datenbank_Eigenschaften_Aendern_Akku(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Event Datenbank_Eigenschaften_Aendern_Modulverteiler(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    ''' <summary>
+    ''' Darf keine hineingezogene Projektdatei geöffnet werden? Wie beim Öffnen aus dem
+    ''' Projektverlauf: wahr, wenn der Anwender die Frage nach dem Speichern des offenen Projekts
+    ''' abbricht (AnfrageSpeichern).
+    ''' </summary>
+    Private Function ImportGesperrt() As Boolean
+        Return Me.AnfrageSpeichern()
+    End Function
+
+    ''' <summary>Öffnet die hineingezogene Projektdatei p_datei, wie das Öffnen aus dem Projektverlauf.</summary>
+    Private Sub ImportDragDrop(ByVal p_datei As String)
+        ModPVscout.LoadProject(p_datei, False)
+    End Sub
+
+    ''' <summary>Die Standortauswahl: der Inhaltsbereich, der die Standortliste in die Standortmaske setzt (setzeStandortListe).</summary>
+    Public ReadOnly Property Standortauswahl As Galnelio.Controls.Navigation.UserMainFrame
+        Get
+            Return Me.navUserMainFrameUserContainer
+        End Get
+    End Property
+
+    ''' <summary>Trägt ein Objekt in den Statusmonitor ein, wie addMessage.</summary>
+    Public Sub fuegeStatusObjektHinzu(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        Me.addMessage(p_obj)
+    End Sub
 
     ''' <summary>Die Modulauswahl lässt ihre Liste füllen, wie schreibeWerte.</summary>
     Public Sub duplicateSelektor(ByVal sender As Object, ByVal p_Filter As Galnelio.PVGenerator.FilterPVModule, ByVal func As UserAuswahlModul.schreibeWerte)

@@ -397,9 +397,18 @@ Partial Class PVModul
 
     Public Property StrangVerschaltungsIndex As Integer
 
-    Public Property PositionY As Integer
+    ''' <summary>Lage des Moduls in cm (Top_cm/Left_cm), nach der die Modulfelder Reihen und Spalten bilden.</summary>
+    Public ReadOnly Property PositionY As Single
+        Get
+            Return Me.Top_cm
+        End Get
+    End Property
 
-    Public Property PositionX As Integer
+    Public ReadOnly Property PositionX As Single
+        Get
+            Return Me.Left_cm
+        End Get
+    End Property
 
     Public Sub onClick()
     End Sub
@@ -925,6 +934,21 @@ Partial Class PVModul
     Public Sub VerschattungAktualisieren()
         Me.updateImage()
     End Sub
+
+    ''' <summary>Waagrechte Lage der Verankerung des Moduls in mm (sein linker Rand, PositionInMM.X); die Ballastzonen der Aufstaenderung pruefen sie gegen die Feldgrenzen in mm.</summary>
+    Public ReadOnly Property Verankerung As Single
+        Get
+            Return Me.PositionInMM.X
+        End Get
+    End Property
+
+    ''' <summary>Reihe und Spalte des Moduls in seinem Modulfeld (ab 1 gezaehlt, Reihen von oben, Spalten von links), wie das Gestellsystem sie beim Einteilen des Feldes setzt.</summary>
+    Public Property IndexReihe As Integer
+
+    Public Property IndexSpalte As Integer
+
+    ''' <summary>Das Modul haelt nur einen Platz frei (kein echtes Modul); die Buegelsetzung uebergeht solche Module.</summary>
+    Public Property IstPlatzhalter As Boolean
 
 End Class
 

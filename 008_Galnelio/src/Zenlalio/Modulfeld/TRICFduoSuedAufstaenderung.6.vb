@@ -25,7 +25,7 @@ Namespace Zenlalio.Modulfeld
                                             ) As KeyValuePair(Of Integer, Tuple(Of Boolean, Boolean))
 
             'Module vom Rand aufsteigend sortieren (Niedrigste Modulkante Y zuerst) und in eine Liste mappen
-            Dim gruppen = PvModule.Where(Function(pim) pim.OberkanteModul_cm >= p_ObereBegrenzung_cm).OrderBy(Function(pim) pim.OberkanteModul_cm).GroupBy(Function(pim) pim.OberkanteModul_cm, Function(oberkante, pims) New With {oberkante, pims}).OrderBy(
+            Dim gruppen = PvModule.Where(Function(pim) pim.Top_cm >= p_ObereBegrenzung_cm).OrderBy(Function(pim) pim.Top_cm).GroupBy(Function(pim) pim.Top_cm, Function(oberkante, pims) New With {oberkante, pims}).OrderBy(
                 Function(gr)
                     ' A row is the set of modules with exactly the same top edge. Rows start at
                     ' p_ObereBegrenzung_cm and go by ascending top edge.
@@ -42,8 +42,8 @@ Namespace Zenlalio.Modulfeld
                 ' The lowest and highest module by lower edge are the ones whose left and right
                 ' distance status is checked. The first row where a requested side is not
                 ' Groesser5Meter ends the search, and that row itself is left unmarked.
-                EvtlGerenderteEck = TryCast(GruppierteModuleAndererArt.OrderBy(Function(pim) pim.UnterkanteModul_cm).First, PVModulTRICF)
-                EvtlGerenderteEck_OS = TryCast(GruppierteModuleAndererArt.OrderByDescending(Function(pim) pim.UnterkanteModul_cm).First, PVModulTRICF)
+                EvtlGerenderteEck = TryCast(GruppierteModuleAndererArt.OrderBy(Function(pim) pim.Bottom_cm).First, PVModulTRICF)
+                EvtlGerenderteEck_OS = TryCast(GruppierteModuleAndererArt.OrderByDescending(Function(pim) pim.Bottom_cm).First, PVModulTRICF)
                 If (p_Links AndAlso EvtlGerenderteEck IsNot Nothing AndAlso EvtlGerenderteEck.StatusAbstandLinks <> EnumStatusAbstaende.Groesser5Meter) OrElse
                         (p_Rechts AndAlso EvtlGerenderteEck_OS IsNot Nothing AndAlso EvtlGerenderteEck_OS.StatusAbstandRechts <> EnumStatusAbstaende.Groesser5Meter) Then
                     Exit For
@@ -76,9 +76,9 @@ Namespace Zenlalio.Modulfeld
 
             'Module des gesonderten Bereichs zeilenweise gruppieren
             Dim gruppen = PvModule.Where(Function(pim) TypeOf pim Is PVModulTRICF AndAlso DirectCast(pim, PVModulTRICF).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung).OrderBy(
-                                                       Function(pim) pim.OberkanteModul_cm
+                                                       Function(pim) pim.Top_cm
                                                    ).GroupBy(
-                                                       Function(pim) pim.OberkanteModul_cm, Function(oberkante, pims) New With {oberkante, pims}
+                                                       Function(pim) pim.Top_cm, Function(oberkante, pims) New With {oberkante, pims}
                                                    ).OrderBy(
                                                        Function(gr)
                                                            Return gr.oberkante
@@ -106,10 +106,10 @@ Namespace Zenlalio.Modulfeld
                     ' Within a row the column index follows the order in PvModule, because rows
                     ' are sorted only by top edge. Both indices start at 1.
                     md.IndexSpalte = o + 1
-                    md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.LinkeKanteModul_cm).Min
-                    md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.RechteKanteModul_cm).Max
-                    md.ModulfeldObereKante_cm = pvmTF.OberkanteModul_cm
-                    md.ModulfeldUntereKante_cm = pvmTF.UnterkanteModul_cm
+                    md.ModulfeldLinkeKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Left_cm).Min
+                    md.ModulfeldRechteKante_cm = ModuleDieserZeile.Select(Function(pm) pm.Right_cm).Max
+                    md.ModulfeldObereKante_cm = pvmTF.Top_cm
+                    md.ModulfeldUntereKante_cm = pvmTF.Bottom_cm
                     ' sizeInMM is in millimetres; for example, 1000 mm gives 100 cm.
                     md.Modulbreite_cm = CSng(pvmTF.sizeInMM.Width / 10)
 
@@ -152,9 +152,9 @@ Namespace Zenlalio.Modulfeld
                 ' Columns 1 to 4 count on the left and N-3 to N on the right. The module edge must
                 ' also lie within 1.1 times the corner width from the field edge.
                 If liegtZwischen(1, anzahlEckmodule, md.IndexSpalte) AndAlso p_linksHinzufuegen Then
-                    Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + eckbreite * 1.1, pvmTF.LinkeKanteModul_cm)
+                    Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + eckbreite * 1.1, pvmTF.Left_cm)
                 ElseIf liegtZwischen(md.AnzahlModuleWaagrecht - (anzahlEckmodule - 1), md.AnzahlModuleWaagrecht, md.IndexSpalte) AndAlso p_rechtsHinzufuegen Then
-                    Return liegtZwischen(md.ModulfeldRechteKante_cm - eckbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.RechteKanteModul_cm)
+                    Return liegtZwischen(md.ModulfeldRechteKante_cm - eckbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.Right_cm)
                 End If
             End If
 
@@ -221,12 +221,12 @@ Namespace Zenlalio.Modulfeld
                 If faktorRandbreite <= 0 Then
                     Return True
                 End If
-                Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + randbreite * 1.1, pvmTF.LinkeKanteModul_cm)
+                Return liegtZwischen(md.ModulfeldLinkeKante_cm, md.ModulfeldLinkeKante_cm + randbreite * 1.1, pvmTF.Left_cm)
             ElseIf liegtZwischen(md.AnzahlModuleWaagrecht - (anzahlRandmodule - 1), md.AnzahlModuleWaagrecht, md.IndexSpalte) AndAlso p_rechtsHinzufuegen Then
                 If faktorRandbreite <= 0 Then
                     Return True
                 End If
-                Return liegtZwischen(md.ModulfeldRechteKante_cm - randbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.RechteKanteModul_cm)
+                Return liegtZwischen(md.ModulfeldRechteKante_cm - randbreite * 1.1, md.ModulfeldRechteKante_cm, pvmTF.Right_cm)
             End If
 
             Return False
