@@ -112,8 +112,8 @@ Partial Public Class FrmModulverteiler
 
         ' This is true as soon as one of German name, English name or article number does not
         ' contain the copy text.
-        nichtKopiert = p_newModulverteiler.Bezeichnung.Deutsch.IndexOf(kopieText) = -1 OrElse _
-                       p_newModulverteiler.Bezeichnung.Englisch.IndexOf(kopieText) = -1 OrElse _
+        nichtKopiert = p_newModulverteiler.Bezeichnung.Beschreibung_de_DE.IndexOf(kopieText) = -1 OrElse _
+                       p_newModulverteiler.Bezeichnung.Beschreibung_en_GB.IndexOf(kopieText) = -1 OrElse _
                        p_newModulverteiler.ArtNr.IndexOf(kopieText) = -1
 
         ' On the first call (p_i = -1), or when any of the three names lacks the copy text, the
@@ -121,20 +121,20 @@ Partial Public Class FrmModulverteiler
         If p_i = -1 OrElse nichtKopiert Then
             '' put the copy text in front of the names
             p_newModulverteiler.ArtNr = kopieText & p_newModulverteiler.ArtNr
-            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Deutsch) Then
-                p_newModulverteiler.Bezeichnung.Deutsch = kopieText & p_newModulverteiler.Bezeichnung.Deutsch
+            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Beschreibung_de_DE) Then
+                p_newModulverteiler.Bezeichnung.Beschreibung_de_DE = kopieText & p_newModulverteiler.Bezeichnung.Beschreibung_de_DE
             End If
-            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Englisch) Then
-                p_newModulverteiler.Bezeichnung.Englisch = kopieText & p_newModulverteiler.Bezeichnung.Englisch
+            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Beschreibung_en_GB) Then
+                p_newModulverteiler.Bezeichnung.Beschreibung_en_GB = kopieText & p_newModulverteiler.Bezeichnung.Beschreibung_en_GB
             End If
         Else
             '' add the number to the copy text
             p_newModulverteiler.ArtNr = p_newModulverteiler.ArtNr.Replace(kopieText, kopieText & p_i)
-            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Deutsch) Then
-                p_newModulverteiler.Bezeichnung.Deutsch = p_newModulverteiler.Bezeichnung.Deutsch.Replace(kopieText, kopieText & p_i)
+            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Beschreibung_de_DE) Then
+                p_newModulverteiler.Bezeichnung.Beschreibung_de_DE = p_newModulverteiler.Bezeichnung.Beschreibung_de_DE.Replace(kopieText, kopieText & p_i)
             End If
-            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Englisch) Then
-                p_newModulverteiler.Bezeichnung.Englisch = p_newModulverteiler.Bezeichnung.Englisch.Replace(kopieText, kopieText & p_i)
+            If Not String.IsNullOrEmpty(p_newModulverteiler.Bezeichnung.Beschreibung_en_GB) Then
+                p_newModulverteiler.Bezeichnung.Beschreibung_en_GB = p_newModulverteiler.Bezeichnung.Beschreibung_en_GB.Replace(kopieText, kopieText & p_i)
             End If
         End If
 

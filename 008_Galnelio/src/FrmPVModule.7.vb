@@ -153,8 +153,8 @@ Partial Public Class FrmPVModule
                 ' article number is not compared, and the loop runs to the end even after a match.
                 For Each l_PVModul As PVModul In m_PVModuleListBenutzer
                     If l_PVModul.Hersteller = p_NeuesPvModul.Hersteller Then
-                        If String.Equals(l_PVModul.Bezeichnung.Englisch, p_NeuesPvModul.Bezeichnung.Englisch) Then
-                            If String.Equals(l_PVModul.Bezeichnung.Deutsch, p_NeuesPvModul.Bezeichnung.Deutsch) Then
+                        If String.Equals(l_PVModul.Bezeichnung.Beschreibung_en_GB, p_NeuesPvModul.Bezeichnung.Beschreibung_en_GB) Then
+                            If String.Equals(l_PVModul.Bezeichnung.Beschreibung_de_DE, p_NeuesPvModul.Bezeichnung.Beschreibung_de_DE) Then
                                 istschonvorhanden = True
                             End If
                         End If

@@ -34,7 +34,7 @@ Partial Public Class UserDachZeichnung
     Private Sub WarnungenAusgeben()
         ' FromArgb(-1) sets every bit, giving opaque white. The monitor colour is reset before the
         ' early returns below.
-        StatusMonitorManager.Instance.BackColor = Color.FromArgb(-1)
+        Galnelio.Controls.StatusMonitor.Instanz.BackColor = Color.FromArgb(-1)
 
         ' Without a DatenDachzeichnung nothing is added or removed, so warnings from the last run
         ' stay as they were.
@@ -45,7 +45,7 @@ Partial Public Class UserDachZeichnung
 
         ' This hint is added on every run that gets past the type check and is never removed here.
         Dim hinweisModulbefestigung As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_HINWEIS_MODULBEFESTIGUNG, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
-        StatusMonitorManager.Instance.Add(hinweisModulbefestigung)
+        Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(hinweisModulbefestigung)
 
         'MiveTro
         If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.MiveTro Then
@@ -53,15 +53,15 @@ Partial Public Class UserDachZeichnung
             ' The statics warning is only ever added on non-flat roofs. Nothing in this method
             ' removes it.
             If Me.Dach.Dachart <> Galnelio.Typ.Dachart.FLACHDACH Then
-                StatusMonitorManager.Instance.Add(mivetroKeineStatik)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(mivetroKeineStatik)
             End If
 
             Dim mivetroKeineKlemmen As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_MiveTro_KEINE_KLEMMEN_RAHMENLOSE_MODULE, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' Modules that are not Artikel.PVModul count as framed, so the warning is removed.
             If TypeOf Me.Dach.PVModul Is Galnelio.Artikel.PVModul AndAlso CType(Me.Dach.PVModul, Galnelio.Artikel.PVModul).Rahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
-                StatusMonitorManager.Instance.Add(mivetroKeineKlemmen)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(mivetroKeineKlemmen)
             Else
-                StatusMonitorManager.Instance.Remove(mivetroKeineKlemmen)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(mivetroKeineKlemmen)
             End If
         End If
 
@@ -70,9 +70,9 @@ Partial Public Class UserDachZeichnung
             ' welvinex reuses the MiveTro message for frameless modules.
             Dim welvinexKeineKlemmen As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_MiveTro_KEINE_KLEMMEN_RAHMENLOSE_MODULE, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If TypeOf Me.Dach.PVModul Is Galnelio.Artikel.PVModul AndAlso CType(Me.Dach.PVModul, Galnelio.Artikel.PVModul).Rahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
-                StatusMonitorManager.Instance.Add(welvinexKeineKlemmen)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(welvinexKeineKlemmen)
             Else
-                StatusMonitorManager.Instance.Remove(welvinexKeineKlemmen)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(welvinexKeineKlemmen)
             End If
         End If
 
@@ -102,15 +102,15 @@ Partial Public Class UserDachZeichnung
             Next
 
             If zuKlein Then
-                StatusMonitorManager.Instance.Add(minimalDimension)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(minimalDimension)
             Else
-                StatusMonitorManager.Instance.Remove(minimalDimension)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(minimalDimension)
             End If
 
             If zuGross Then
-                StatusMonitorManager.Instance.Add(maximalDimension)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(maximalDimension)
             Else
-                StatusMonitorManager.Instance.Remove(maximalDimension)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(maximalDimension)
             End If
 
             ' Both field sizes are multiplied by 1000 before being compared with 2400, so 2.4 is
@@ -119,27 +119,27 @@ Partial Public Class UserDachZeichnung
             If TypeOf daten.Gestell Is PVscout.Gestellsystem.SelraRio.Miralux3AufstaenderungOstWest AndAlso _
                (CType(daten.Gestell, PVscout.Gestellsystem.SelraRio.Miralux3AufstaenderungOstWest).FeldLaenge * 1000D > 2400D OrElse _
                 CType(daten.Gestell, PVscout.Gestellsystem.SelraRio.Miralux3AufstaenderungOstWest).FeldBreite * 1000D > 2400D) Then
-                StatusMonitorManager.Instance.Add(maximaleBelastung)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(maximaleBelastung)
             Else
-                StatusMonitorManager.Instance.Remove(maximaleBelastung)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(maximaleBelastung)
             End If
         End If
 
         'IXRATEC
         Dim rectecEurocode As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_RECTEC_EUROCODE, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
         If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.IXRATEC Then
-            StatusMonitorManager.Instance.Add(rectecEurocode)
+            Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(rectecEurocode)
 
             Dim rectecBallast As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_RECTEC_BALLAST, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' On a flat roof the ballast warning is added. On a Blechfalz or Kalzip roof it is
             ' neither added nor removed, so it keeps whatever state it had before.
             If daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
-                StatusMonitorManager.Instance.Add(rectecBallast)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(rectecBallast)
             ElseIf daten.Dacheindeckung <> Galnelio.Typ.Dacheindeckung.BLECHFALZ AndAlso daten.Dacheindeckung <> Galnelio.Typ.Dacheindeckung.KALZIPDACH Then
-                StatusMonitorManager.Instance.Remove(rectecBallast)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(rectecBallast)
             End If
         Else
-            StatusMonitorManager.Instance.Remove(rectecEurocode)
+            Galnelio.Controls.StatusMonitor.Instanz.Remove(rectecEurocode)
         End If
 
         ' Velterex skips this whole block, including the redraw and the module field check. The
@@ -157,9 +157,9 @@ Partial Public Class UserDachZeichnung
                    Me.Dach.RoofElemente.ListePVModule.Count > 0 AndAlso _
                    (Me.Dach.RoofElemente.ListeSchienen Is Nothing OrElse Me.Dach.RoofElemente.ListeSchienen.Count = 0) AndAlso _
                    Einstellungen.GestellsystemPruefen() Then
-                    StatusMonitorManager.Instance.Add(gestellsystemPasstNicht)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(gestellsystemPasstNicht)
                 Else
-                    StatusMonitorManager.Instance.Remove(gestellsystemPasstNicht)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(gestellsystemPasstNicht)
                 End If
             End If
 
@@ -170,9 +170,9 @@ Partial Public Class UserDachZeichnung
                 Dim onefizallHochsicke As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_ONEFIZALL_HOCHSICKE, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The hint stays up while the drawing has no rails and is removed once any exist.
                 If Me.Dach.Data.ListeSchienen Is Nothing OrElse Not Me.Dach.Data.ListeSchienen.Count > 0 Then
-                    StatusMonitorManager.Instance.Add(onefizallHochsicke)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(onefizallHochsicke)
                 Else
-                    StatusMonitorManager.Instance.Remove(onefizallHochsicke)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(onefizallHochsicke)
                 End If
             End If
 
@@ -183,18 +183,18 @@ Partial Public Class UserDachZeichnung
                 ' This check uses the same no-rails test as the hint above, but applies to any
                 ' maker whose rack is not elevated.
                 If Me.Dach.Data.ListeSchienen Is Nothing OrElse Not Me.Dach.Data.ListeSchienen.Count > 0 Then
-                    StatusMonitorManager.Instance.Add(hochsickeBefestigt)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(hochsickeBefestigt)
                 Else
-                    StatusMonitorManager.Instance.Remove(hochsickeBefestigt)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(hochsickeBefestigt)
                 End If
             End If
 
             'Kurze Seite klemmbar
             Dim kurzeSeiteUndefiniert As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.KURZE_SEITE_KLEMMBAR_UNDEFINIERT, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If Me.KurzeSeiteKlemmbarUndefiniert(daten, Me.Dach.RoofElemente) Then
-                StatusMonitorManager.Instance.Add(kurzeSeiteUndefiniert)
+                Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(kurzeSeiteUndefiniert)
             Else
-                StatusMonitorManager.Instance.Remove(kurzeSeiteUndefiniert)
+                Galnelio.Controls.StatusMonitor.Instanz.Remove(kurzeSeiteUndefiniert)
             End If
 
             'Module nicht verlängerbar
@@ -212,9 +212,9 @@ Partial Public Class UserDachZeichnung
             ' With LanvotraPlan the warning is neither added nor removed.
             If Not String.Equals(CType(Me.Dach.Data, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN) Then
                 If nichtVerlaengerbar.Count > 0 Then
-                    StatusMonitorManager.Instance.Add(moduleNichtVerlaengerbar)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(moduleNichtVerlaengerbar)
                 Else
-                    StatusMonitorManager.Instance.Remove(moduleNichtVerlaengerbar)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(moduleNichtVerlaengerbar)
                 End If
             End If
 
@@ -225,18 +225,18 @@ Partial Public Class UserDachZeichnung
             If TypeOf Me.Dach.Data.Gestell Is PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia Then
                 Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = CType(Me.Dach.Data.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
                 If gestellCalnovia.KlemmenVorhanden Then
-                    StatusMonitorManager.Instance.Remove(klemmenNichtVorhanden)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(klemmenNichtVorhanden)
                 Else
-                    StatusMonitorManager.Instance.Add(klemmenNichtVorhanden)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(klemmenNichtVorhanden)
                 End If
             End If
 
             If TypeOf Me.Dach.Data.Gestell Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
                 Dim gestellRallaTix As PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix = CType(Me.Dach.Data.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
                 If gestellRallaTix.KlemmenVorhanden Then
-                    StatusMonitorManager.Instance.Remove(klemmenNichtVorhanden)
+                    Galnelio.Controls.StatusMonitor.Instanz.Remove(klemmenNichtVorhanden)
                 Else
-                    StatusMonitorManager.Instance.Add(klemmenNichtVorhanden)
+                    Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(klemmenNichtVorhanden)
                 End If
             End If
 

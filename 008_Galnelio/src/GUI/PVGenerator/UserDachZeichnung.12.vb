@@ -49,9 +49,9 @@ Partial Public Class UserDachZeichnung
         MsgWelvotiaAsymetrisch = New SM.Objekt(SM.Message.WELVOTIA_GARLEREN_MODULFELD_ASYMETRISCH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
         ' An asymmetric field only raises the warning when roof hook mounting is selected.
         If asym AndAlso CType(p_dz.BasisGestellsystem, PVscout.BaseGestellsystem.Welvotia).Dachhakenmontage Then
-            ModPVscout.StatusMonitor.Add(MsgWelvotiaAsymetrisch)
+            SM.Instanz.AddObjekt(MsgWelvotiaAsymetrisch)
         Else
-            ModPVscout.StatusMonitor.Remove(MsgWelvotiaAsymetrisch)
+            SM.Instanz.Remove(MsgWelvotiaAsymetrisch)
         End If
 
 #Region "Garleren parameter"
@@ -63,17 +63,17 @@ Partial Public Class UserDachZeichnung
         ' This variant only appears when modules are placed. With an empty layout, a mismatch
         ' shows only the roof variant below.
         If Not TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) AndAlso Me.Zeichnung.RoofElemente.ListePVModule.Count > 0 Then
-            ModPVscout.StatusMonitor.Add(MsgWelvotiaParamPasst)
+            SM.Instanz.AddObjekt(MsgWelvotiaParamPasst)
         Else
-            ModPVscout.StatusMonitor.Remove(MsgWelvotiaParamPasst)
+            SM.Instanz.Remove(MsgWelvotiaParamPasst)
         End If
 
         ' The roof variant does not depend on the module count, so both messages can show at the
         ' same time.
         If TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).PasstZuDach(Me.Zeichnung.Dachneigung, Me.DatenDachzeichnung.Dacheindeckung, Me.Zeichnung.Lattenabstand) Then
-            ModPVscout.StatusMonitor.Remove(MsgWelvotiaParamPasstDach)
+            SM.Instanz.Remove(MsgWelvotiaParamPasstDach)
         Else
-            ModPVscout.StatusMonitor.Add(MsgWelvotiaParamPasstDach)
+            SM.Instanz.AddObjekt(MsgWelvotiaParamPasstDach)
         End If
 #End Region
 
@@ -82,13 +82,13 @@ Partial Public Class UserDachZeichnung
         ' Three or more roof areas count across the whole project, not just this drawing. A single
         ' double-row field also triggers the check.
         If ModPVscout.g_projekt.Dachflaechen.Count >= 3 OrElse doppelreihig Then
-            ModPVscout.StatusMonitor.Add(MsgWelvotiaStatiker)
+            SM.Instanz.AddObjekt(MsgWelvotiaStatiker)
             ' The status entry is added either way. The message box only adds a visible prompt.
             If p_MsgBoxAnzeigen Then
                 MessageBox.Show(Galnelio.Sprache.Uebersetzer.Text(""), "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
         Else
-            ModPVscout.StatusMonitor.Remove(MsgWelvotiaStatiker)
+            SM.Instanz.Remove(MsgWelvotiaStatiker)
         End If
 
         'Zusätzliche Dachlatte notwendig
@@ -96,9 +96,9 @@ Partial Public Class UserDachZeichnung
         ' The limit includes its boundary: a spacing of exactly 2.4 already adds the message. It
         ' uses Farbe.OK, unlike the other Garleren warnings.
         If TryCast(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).Teleskoprohrabstand >= 2.4 Then
-            ModPVscout.StatusMonitor.Add(MsgWelvotiaDachlatte)
+            SM.Instanz.AddObjekt(MsgWelvotiaDachlatte)
         Else
-            ModPVscout.StatusMonitor.Remove(MsgWelvotiaDachlatte)
+            SM.Instanz.Remove(MsgWelvotiaDachlatte)
         End If
 
     End Sub
@@ -123,9 +123,9 @@ Partial Public Class UserDachZeichnung
         If p_dz.Gestellsystem IsNot Nothing AndAlso p_dz.BasisGestellsystem.Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX Then
             MsgSingleFixH = New SM.Objekt(SM.Message.DACHZEICHNUNG_MODULE_MIT_SINGLEFIXH_NICHT_MOEGLICH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             If p_dz.Gestellsystem IsNot Nothing AndAlso CType(p_dz.Gestellsystem, PVscout.Gestellsystem.Calnovia.SingleFix).Variante.IstH AndAlso p_dz.PVModul.PVModulrahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
-                ModPVscout.StatusMonitor.Add(MsgSingleFixH)
+                SM.Instanz.AddObjekt(MsgSingleFixH)
             Else
-                ModPVscout.StatusMonitor.Remove(MsgSingleFixH)
+                SM.Instanz.Remove(MsgSingleFixH)
             End If
         End If
 
@@ -173,41 +173,41 @@ Partial Public Class UserDachZeichnung
             'Lücke zu groß: kein normales Layout möglich
             MsgLuecke = New SM.Objekt(SM.Message.DACHZEICHNUNG_ALUGRID_LUECKE_ZU_GROSS, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             If lueckeZuGross Then
-                ModPVscout.StatusMonitor.Add(MsgLuecke)
+                SM.Instanz.AddObjekt(MsgLuecke)
             Else
-                ModPVscout.StatusMonitor.Remove(MsgLuecke)
+                SM.Instanz.Remove(MsgLuecke)
             End If
 
             MsgLongrailNurEinModulfeld = New SM.Objekt(SM.Message.DACHZEICHNUNG_ALUGRID_NUR_EIN_MODULFELD, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             ' More than one module field raises the warning. Zero or one field clears it.
             If StatikModulfelder.Count > 1 Then
-                ModPVscout.StatusMonitor.Add(MsgLongrailNurEinModulfeld)
+                SM.Instanz.AddObjekt(MsgLongrailNurEinModulfeld)
             Else
-                ModPVscout.StatusMonitor.Remove(MsgLongrailNurEinModulfeld)
+                SM.Instanz.Remove(MsgLongrailNurEinModulfeld)
             End If
 
             'Module im Randbereich: kein normales Layout möglich
             MsgModuleImRandbereich = New SM.Objekt(SM.Message.DACHZEICHNUNG_ALUGRID_MODULE_IM_RANDBEREICH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             If moduleImRandbereich Then
-                ModPVscout.StatusMonitor.Add(MsgModuleImRandbereich)
+                SM.Instanz.AddObjekt(MsgModuleImRandbereich)
             Else
-                ModPVscout.StatusMonitor.Remove(MsgModuleImRandbereich)
+                SM.Instanz.Remove(MsgModuleImRandbereich)
             End If
 
             'Dachflächen nur mit gerahmten Modulen möglich
             MsgCalnoviaRahmenlose = New SM.Objekt(SM.Message.DACHZEICHNUNG_ALUGRID_RAHMENLOSE_NICHT_MOEGLICH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             If p_dz.PVModul.PVModulrahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
-                ModPVscout.StatusMonitor.Remove(MsgCalnoviaRahmenlose)
+                SM.Instanz.Remove(MsgCalnoviaRahmenlose)
             Else
-                ModPVscout.StatusMonitor.Add(MsgCalnoviaRahmenlose)
+                SM.Instanz.AddObjekt(MsgCalnoviaRahmenlose)
             End If
 
             MsgSchnelllast = New SM.Objekt(SM.Message.USERDACHZEICHNUNG_WARNUNG_ALUGRID_SCHNELLAST_ZU_GROSS, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
             ' Spans up to and including 2.4 clear the warning. Anything larger adds it.
             If CType(Me.DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).Spannweite <= 2.4 Then
-                ModPVscout.StatusMonitor.Remove(MsgSchnelllast)
+                SM.Instanz.Remove(MsgSchnelllast)
             Else
-                ModPVscout.StatusMonitor.Add(MsgSchnelllast)
+                SM.Instanz.AddObjekt(MsgSchnelllast)
             End If
         End If
 
@@ -219,9 +219,9 @@ Partial Public Class UserDachZeichnung
             ' AluGrid100 uses its own message, with the same rule that more than one field raises
             ' the warning.
             If StatikModulfelder.Count > 1 Then
-                ModPVscout.StatusMonitor.Add(MsgAluGrid100NurEinModulfeld)
+                SM.Instanz.AddObjekt(MsgAluGrid100NurEinModulfeld)
             Else
-                ModPVscout.StatusMonitor.Remove(MsgAluGrid100NurEinModulfeld)
+                SM.Instanz.Remove(MsgAluGrid100NurEinModulfeld)
             End If
         End If
 

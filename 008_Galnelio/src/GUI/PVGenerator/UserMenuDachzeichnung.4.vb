@@ -23,6 +23,11 @@ Partial Class UserMenuDachzeichnung
         End If
     End Sub
 
+    ''' <summary>Die Dachzeichnung, auf der das Menü arbeitet (das aktive Dach); Nothing ohne Dach.</summary>
+    Private Function getUserMenuDachzeichnungForm() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Return ModPVscout.getAktiveDachzeichnung()
+    End Function
+
     ''' <summary>
     ''' Sets the Laengs tooltip from the item's Enabled state and shows or clears the matching
     ''' status message. The form must already be set, because its rack system is read without a

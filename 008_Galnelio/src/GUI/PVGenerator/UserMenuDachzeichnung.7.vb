@@ -49,27 +49,27 @@ Partial Public Class UserMenuDachzeichnung
         ' both to lengthwise-only.
         If TypeOf p_BaseGSys Is BaseGS.Velterex Then
             If p_Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
-                Me.menuItemModuleQuer.Enabled = False
-                Me.menuItemModuleLaengs.Enabled = True
+                Me.menuItemModulAddQuer.Enabled = False
+                Me.menuItemModulAddLaengs.Enabled = True
             ElseIf DirectCast(p_BaseGSys, BaseGS.Velterex).IstQuerMontage Then
-                Me.menuItemModuleQuer.Enabled = True
-                Me.menuItemModuleLaengs.Enabled = False
+                Me.menuItemModulAddQuer.Enabled = True
+                Me.menuItemModulAddLaengs.Enabled = False
             Else
-                Me.menuItemModuleQuer.Enabled = False
-                Me.menuItemModuleLaengs.Enabled = True
+                Me.menuItemModulAddQuer.Enabled = False
+                Me.menuItemModulAddLaengs.Enabled = True
             End If
             If DirectCast(p_BaseGSys, BaseGS.Velterex).GestellsystemArt = Ixdalio.Typ.GestellsystemArt.METASOLE Then
-                Me.menuItemModuleQuer.Enabled = False
-                Me.menuItemModuleLaengs.Enabled = True
+                Me.menuItemModulAddQuer.Enabled = False
+                Me.menuItemModulAddLaengs.Enabled = True
             End If
         ElseIf p_IGestellsystem IsNot Nothing Then
             ' Systems other than Velterex decide for themselves which orientations the roof
             ' construction allows.
-            Me.menuItemModuleQuer.Enabled = p_IGestellsystem.istQuerMoeglich(p_Dachkonstruktion)
-            Me.menuItemModuleLaengs.Enabled = p_IGestellsystem.istLaengsMoeglich(p_Dachkonstruktion)
+            Me.menuItemModulAddQuer.Enabled = p_IGestellsystem.istQuerMoeglich(p_Dachkonstruktion)
+            Me.menuItemModulAddLaengs.Enabled = p_IGestellsystem.istLaengsMoeglich(p_Dachkonstruktion)
         Else
-            Me.menuItemModuleQuer.Enabled = False
-            Me.menuItemModuleLaengs.Enabled = False
+            Me.menuItemModulAddQuer.Enabled = False
+            Me.menuItemModulAddLaengs.Enabled = False
         End If
 
         If Not TypeOf ModPVscout.getAktiveDachzeichnung().BaseGestellsystem Is BaseGS.Velterex Then
@@ -80,8 +80,8 @@ Partial Public Class UserMenuDachzeichnung
         ' Copies the enabled state of the menu buttons into the roof element's context menu, but
         ' only when the drawing control exists.
         If CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1 IsNot Nothing Then
-            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModuleQuer.Enabled)
-            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModuleLaengs.Enabled)
+            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddQuer.Enabled)
+            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddLaengs.Enabled)
         End If
     End Sub
 

@@ -115,6 +115,13 @@ Namespace Galnelio.Datentypen
             Return If(text, String.Empty)
         End Function
 
+        ''' <summary>Der Text, den der Artikel zeigt (getArtikelText; die Speicherliste vergleicht Artikel darüber).</summary>
+        <XmlIgnore> Public ReadOnly Property Ergebnis As String
+            Get
+                Return getArtikelText()
+            End Get
+        End Property
+
         Public Overrides Function ToString() As String
             Return getArtikelText()
         End Function
