@@ -53,8 +53,8 @@
     Friend WithEvents TabContainerDatensaetze As System.Windows.Forms.TabPage
     Friend WithEvents tabBetriebsdaten As System.Windows.Forms.TabPage
     Friend WithEvents labHinweis As Galnelio.Controls.LabelLanguage
-    Friend WithEvents labSchreibschutz As Galnelio.Controls.LabelLanguage
-    Friend WithEvents labFreigabe As Galnelio.Controls.LabelLanguage
+    Friend WithEvents labSchreibschutz As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents labFreigabe As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chkMaxLadeleistung As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chkMaxEntladeleistung As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chkNotstrom As Galnelio.Controls.CheckBoxLanguage
@@ -195,8 +195,8 @@
         Me.TabContainerDatensaetze = New System.Windows.Forms.TabPage() With {.Name = "TabContainerDatensaetze", .Visible = False}
         Me.tabBetriebsdaten = New System.Windows.Forms.TabPage() With {.Name = "tabBetriebsdaten", .Visible = False}
         Me.labHinweis = New Galnelio.Controls.LabelLanguage() With {.Name = "labHinweis", .Visible = False}
-        Me.labSchreibschutz = New Galnelio.Controls.LabelLanguage() With {.Name = "labSchreibschutz", .Visible = False}
-        Me.labFreigabe = New Galnelio.Controls.LabelLanguage() With {.Name = "labFreigabe", .Visible = False}
+        Me.labSchreibschutz = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "labSchreibschutz", .Visible = False}
+        Me.labFreigabe = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "labFreigabe", .Visible = False}
         Me.chkMaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxLadeleistung", .Visible = False}
         Me.chkMaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxEntladeleistung", .Visible = False}
         Me.chkNotstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkNotstrom", .Visible = False}

@@ -170,7 +170,7 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Private Sub FehlerhafteModuleAufVerlaengernPruefen()
 
-        Dim art_d_dach As Dachkonstruktion
+        Dim art_d_dach As Galnelio.Typ.Dachkonstruktion
         Dim an_EW_oder_Sparren As Boolean
         Dim r_aktuelleDaten As DatenDachzeichnung
         Dim aktuelleRegion As System.Drawing.Region
@@ -178,21 +178,21 @@ Partial Public Class UserDachZeichnung
         ' DirectCast throws if the roof data is not a DatenDachzeichnung.
         r_aktuelleDaten = DirectCast(Me.Roof1.RoofData, DatenDachzeichnung)
 
-        art_d_dach = Dachkonstruktion.UNBEKANNT
+        art_d_dach = Galnelio.Typ.Dachkonstruktion.UNBEKANNT
         an_EW_oder_Sparren = False
 
         '--------------------------------------------------------------------------------- Dachart bestimmen:
 
         If r_aktuelleDaten.ModulfelderSindTrapezblech AndAlso r_aktuelleDaten.GestellInfo.IstTrapezblech Then
-            art_d_dach = Dachkonstruktion.BLECHDACH
+            art_d_dach = Galnelio.Typ.Dachkonstruktion.BLECHDACH
             an_EW_oder_Sparren = True
-        ElseIf r_aktuelleDaten.Dachart.Equals(Dachkonstruktion.SPARRENDACH) Then
-            art_d_dach = Dachkonstruktion.SPARRENDACH
+        ElseIf r_aktuelleDaten.Dachart.Equals(Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then
+            art_d_dach = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
             an_EW_oder_Sparren = True
         Else
             ' Every other roof type, UNBEKANNT included, is treated as a purlin roof, without
             ' mounting on rafters.
-            art_d_dach = Dachkonstruktion.PFETTENDACH
+            art_d_dach = Galnelio.Typ.Dachkonstruktion.PFETTENDACH
             an_EW_oder_Sparren = False
         End If
 

@@ -41,7 +41,7 @@ Namespace GUI.PVGenerator
             Dim vertikalAusrichtung As Boolean = True
 
             'Map: Key:Bezugsdistanz zur Haltekante; Value: Liste der PV-Module in der Bezugsspalte / reihe
-            Dim PVreihenLUTloseKlemmen As SortedList(Of Double, List(Of PVModul))
+            Dim PVreihenLUTloseKlemmen As SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
 
             ' Returns before the reset, so with no rails every module keeps its earlier
             ' MoeglicherErweiterungsbedarf. It also guards the later reads of ListeSchienen(0).
@@ -52,17 +52,17 @@ Namespace GUI.PVGenerator
 
             ' Rows are keyed by exact Double position, so modules that differ in position by any
             ' amount form separate rows. SortedList yields the rows in ascending position.
-            PVreihenLUTloseKlemmen = New SortedList(Of Double, List(Of PVModul))
-            For Each loseKlemme As PVModul In Me.RoofElemente.ListePVModule
+            PVreihenLUTloseKlemmen = New SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
+            For Each loseKlemme As Galnelio.Dachzeichnung.Controls.PVModul In Me.RoofElemente.ListePVModule
 
                 If vertikalAusrichtung = False Then
                     If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionXmm) = False Then
-                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionXmm, New List(Of PVModul))
+                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionXmm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                     End If
                     PVreihenLUTloseKlemmen(loseKlemme.PositionXmm).Add(loseKlemme)
                 Else
                     If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionYmm) = False Then
-                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionYmm, New List(Of PVModul))
+                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionYmm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                     End If
                     PVreihenLUTloseKlemmen(loseKlemme.PositionYmm).Add(loseKlemme)
                 End If
@@ -71,10 +71,10 @@ Namespace GUI.PVGenerator
                 loseKlemme.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.nichtVerlaengerbar
             Next
             'diese Schleife stößt die Nachbearbeitung an. Sie prüft die Verlängerbarkeit der PV-Module am 'freien' Ende
-            For Each PVreihe As List(Of PVModul) In PVreihenLUTloseKlemmen.Values
+            For Each PVreihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In PVreihenLUTloseKlemmen.Values
                 'Bezug auf die gleiche linke Kante der PV Module der Reihe=PV reihe(0)
                 If Me.RoofElemente.ListeSchienen(0).isVertical = True Then
-                    For Each PVm As PVModul In PVreihe
+                    For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Only a module with no neighbour to its left is an open end. Inner
                         ' modules stay nichtVerlaengerbar.
                         If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
@@ -120,7 +120,7 @@ Namespace GUI.PVGenerator
                     Next
 
                     '**********hiessen überall schiene0.linkeKante, nach Verlängerung nach rechts zeigt Schiene aber nach links,deswegen immer: rechteKante !!!****************************************
-                    For Each PVm As PVModul In PVreihe
+                    For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Same check as above, for modules with no neighbour to the right.
                         If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
@@ -159,7 +159,7 @@ Namespace GUI.PVGenerator
                         End If
                     Next
                 ElseIf Me.RoofElemente.ListeSchienen(0).isHorizontal = True Then
-                    For Each PVm As PVModul In PVreihe
+                    For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' For horizontal rails, the open end is a module with nothing above it.
                         If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
@@ -203,7 +203,7 @@ Namespace GUI.PVGenerator
                         End If
                     Next
 
-                    For Each PVm As PVModul In PVreihe
+                    For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion

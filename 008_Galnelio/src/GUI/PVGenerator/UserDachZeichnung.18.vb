@@ -30,7 +30,7 @@ Partial Public Class UserDachZeichnung
 #End Region
 
 #Region "Funktionen"
-    Private Function getModultraegerUnterModul(ByVal p_pvm As PVModul) As List(Of Dachzeichnung.Controls.Rail)
+    Private Function getModultraegerUnterModul(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As List(Of Dachzeichnung.Controls.Rail)
         Dim ret As New List(Of Dachzeichnung.Controls.Rail)
         For Each rail As Dachzeichnung.Controls.Rail In Roof1.RoofElemente1.ListeSchienen
             If rail.ArtDerSchiene = enumArtDerSchiene.Modultraeger OrElse rail.ArtDerSchiene = enumArtDerSchiene.Normal Then
@@ -56,7 +56,7 @@ Partial Public Class UserDachZeichnung
         Return ret
     End Function
 
-    Private Function getGrundtraegerUnterModul(ByVal p_pvm As PVModul) As List(Of Dachzeichnung.Controls.Rail)
+    Private Function getGrundtraegerUnterModul(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As List(Of Dachzeichnung.Controls.Rail)
         Dim ret As New List(Of Dachzeichnung.Controls.Rail)
         For Each rail As Dachzeichnung.Controls.Rail In Roof1.RoofElemente1.ListeSchienen
             If rail.ArtDerSchiene = enumArtDerSchiene.Grundtraeger Then

@@ -86,7 +86,7 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventSelectedPVDisturbObjectChanged(sender, CType(Me.DZFC1.aktuelleRoofElemente, RoofElemente))
     End Sub
 
-    Private Sub Roof1_SelectedModulChanged(ByRef sender As PVModul, ByVal e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
+    Private Sub Roof1_SelectedModulChanged(ByRef sender As Galnelio.Dachzeichnung.Controls.PVModul, ByVal e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
         RaiseEvent SelectedModulChanged(sender, p_AnzahlSelectedPVModule, CType(Me.DZFC1.aktuelleRoofElemente, RoofElemente))
     End Sub
 

@@ -19,29 +19,29 @@ Partial Public Class UserMenuDachzeichnung
     Private Sub menuItemModulVerschiebenRechts_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
         ' The handlers run synchronously between the two status events, so the waiting state
         ' covers the whole action.
-        RaiseEvent eventWaitingStatusChanged(Me, True)
+        RaiseEvent eventWaitingStatusChanged(True)
         ' Unlike the other view actions, this passes the control itself as sender, not the clicked
         ' menu item.
         RaiseEvent eventMenuDachzeichnungModulVerschiebenRechts(Me, p_e)
-        RaiseEvent eventWaitingStatusChanged(Me, False)
+        RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
     Private Sub menuItemGestellsystemAnsicht_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent eventWaitingStatusChanged(Me, True)
+        RaiseEvent eventWaitingStatusChanged(True)
         RaiseEvent eventMenuDachzeichnungAnsichtGestellsystem(p_sender, p_e)
-        RaiseEvent eventWaitingStatusChanged(Me, False)
+        RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
     Private Sub menuItemModulAnsicht_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent eventWaitingStatusChanged(Me, True)
+        RaiseEvent eventWaitingStatusChanged(True)
         RaiseEvent eventMenuDachzeichnungAnsichtModul(p_sender, p_e)
-        RaiseEvent eventWaitingStatusChanged(Me, False)
+        RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
     Private Sub menuItemStatikBerechnen_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent eventWaitingStatusChanged(Me, True)
+        RaiseEvent eventWaitingStatusChanged(True)
         RaiseEvent eventMenuDachzeichnungStatik(p_sender, p_e)
-        RaiseEvent eventWaitingStatusChanged(Me, False)
+        RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
     Private Sub menuItemNennleistungsvorschlagBerechnen_mit_Akku_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
@@ -57,13 +57,13 @@ Partial Public Class UserMenuDachzeichnung
 #Region "Events"
 
     Private Sub menuItemZiegelRaster_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        RaiseEvent eventWaitingStatusChanged(Me, True)
+        RaiseEvent eventWaitingStatusChanged(True)
         Dim abbrechen As Boolean = False
         ' abbrechen is not read after the handlers return.
         RaiseEvent eventMenuDachzeichnungZiegelRaster(p_sender, p_e, abbrechen)
         ' The item text is cleared after every click, regardless of what the handlers did.
         Me.menuItemZiegelRaster.Text = ""
-        RaiseEvent eventWaitingStatusChanged(Me, False)
+        RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
 
