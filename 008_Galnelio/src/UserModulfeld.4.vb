@@ -57,22 +57,22 @@ Partial Public Class UserModulfeld
         Me.Cursor = Cursors.WaitCursor
 
         ' The mode is set back to Normal before the margins and layout are applied.
-        If CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus <> Galnelio.Dachzeichnung.enumDachModus.Normal Then
-            CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus = Galnelio.Dachzeichnung.enumDachModus.Normal
+        If CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus <> Galnelio.Dachzeichnung.enumDachModus.Normal Then
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus = Galnelio.Dachzeichnung.enumDachModus.Normal
         End If
 
         ' Belegung takes the input divided by 100 as Single, while Vorschau takes it unscaled as
         ' Integer. For example, 35 becomes 0.35 here and 35 in Vorschau.
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
 
         ' CInt rounds halves to the nearest even number, so 12.5 becomes 12 and 13.5 becomes 14.
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandOben = CInt(muFeldOben.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandRechts = CInt(muFeldrechts.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandLinks = CInt(muFeldLinks.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandOben = CInt(muFeldOben.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandRechts = CInt(muFeldrechts.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandLinks = CInt(muFeldLinks.Value)
 
         If rbFeldDimension.Checked Then
             'FeldDimension wurde festgelegt.
@@ -87,8 +87,8 @@ Partial Public Class UserModulfeld
         End If
 
         ' Redrawing runs last so it picks up the new margins and the refreshed modules.
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
 
         Me.Cursor = Cursors.Default
 
@@ -101,18 +101,18 @@ Partial Public Class UserModulfeld
     Friend Sub btnRandUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
 
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
 
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandOben = CInt(muFeldOben.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandRechts = CInt(muFeldrechts.Value)
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandLinks = CInt(muFeldLinks.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandOben = CInt(muFeldOben.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandRechts = CInt(muFeldrechts.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandLinks = CInt(muFeldLinks.Value)
 
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
-        CType(CType(myParentForm, FrmMain).PVGenerator.AktiveDachZeichnung, GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
 
         Me.Cursor = Cursors.Default
 

@@ -34,73 +34,73 @@ Partial Public Class UserMenuDachzeichnung
             menuItemCut.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.57.gif"))
             AddHandler menuItemCut.Click, AddressOf menuItemCut_Click
 
-            AkkuNennleistungtoolStripTextBox.Text = GetStr(4770)
+            AkkuNennleistungtoolStripTextBox.Text = Galnelio.Sprache.Language.getText(4770)
 
             With m_btToolBarAzimuth
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.639.gif"))
-                .ToolTipText = GetStr(223566)
+                .ToolTipText = Galnelio.Sprache.Language.getText(223566)
             End With
 
             ' Modul anbauen
             With menuItemModulAnbauenLinks
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.305.gif"))
-                .Text = GetStr(223700)
-                .ToolTipText = GetStr(223700)
+                .Text = Galnelio.Sprache.Language.getText(223700)
+                .ToolTipText = Galnelio.Sprache.Language.getText(223700)
                 AddHandler .Click, AddressOf menuItemModulAnbauenLinks_Click
             End With
 
             With menuItemModulAnbauenRechts
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.308.gif"))
-                .Text = GetStr(223836)
-                .ToolTipText = GetStr(223836)
+                .Text = Galnelio.Sprache.Language.getText(223836)
+                .ToolTipText = Galnelio.Sprache.Language.getText(223836)
                 AddHandler .Click, AddressOf menuItemModulAnbauenRechts_Click
             End With
 
             With menuItemModulAnbauenOben
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.306.gif"))
-                .Text = GetStr(223970)
-                .ToolTipText = GetStr(223970)
+                .Text = Galnelio.Sprache.Language.getText(223970)
+                .ToolTipText = Galnelio.Sprache.Language.getText(223970)
                 AddHandler .Click, AddressOf menuItemModulAnbauenOben_Click
             End With
 
             With menuItemModulAnbauenUnten
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.307.gif"))
-                .Text = GetStr(224102)
-                .ToolTipText = GetStr(224102)
+                .Text = Galnelio.Sprache.Language.getText(224102)
+                .ToolTipText = Galnelio.Sprache.Language.getText(224102)
                 AddHandler .Click, AddressOf menuItemModulAnbauenUnten_Click
             End With
 
             With m_btAnsicht3DHaus
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.523.gif"))
-                .ToolTipText = GetStr(224308)
+                .ToolTipText = Galnelio.Sprache.Language.getText(224308)
             End With
 
             ' Modul verschieben
             With menuItemModulVerschiebenLinks
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.398.gif"))
-                .Text = GetStr(225880)
-                .ToolTipText = GetStr(225880)
+                .Text = Galnelio.Sprache.Language.getText(225880)
+                .ToolTipText = Galnelio.Sprache.Language.getText(225880)
                 AddHandler .Click, AddressOf menuItemModulVerschiebenLinks_Click
             End With
 
             With menuItemModulVerschiebenRechts
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.399.gif"))
-                .Text = GetStr(226034)
-                .ToolTipText = GetStr(226034)
+                .Text = Galnelio.Sprache.Language.getText(226034)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226034)
                 AddHandler .Click, AddressOf menuItemModulVerschiebenRechts_Click
             End With
 
             With menuItemModulVerschiebenOben
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.395.gif"))
-                .Text = GetStr(226186)
-                .ToolTipText = GetStr(226186)
+                .Text = Galnelio.Sprache.Language.getText(226186)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226186)
                 AddHandler .Click, AddressOf menuItemModulVerschiebenOben_Click
             End With
 
             With menuItemModulVerschiebenUnten
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.401.gif"))
-                .Text = GetStr(226336)
-                .ToolTipText = GetStr(226336)
+                .Text = Galnelio.Sprache.Language.getText(226336)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226336)
                 AddHandler .Click, AddressOf menuItemModulVerschiebenUnten_Click
             End With
 
@@ -122,16 +122,16 @@ Partial Public Class UserMenuDachzeichnung
 
             ' Ansicht
             menuItemZoomPlus.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.46.gif"))
-            menuItemZoomPlus.ToolTipText = GetStr(226510)
+            menuItemZoomPlus.ToolTipText = Galnelio.Sprache.Language.getText(226510)
             AddHandler menuItemZoomPlus.Click, AddressOf menuItemZoomPlus_Click
 
             menuItemZoomMinus.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.47.gif"))
             AddHandler menuItemZoomMinus.Click, AddressOf menuItemZoomMinus_Click
-            menuItemZoomMinus.ToolTipText = GetStr(226570)
+            menuItemZoomMinus.ToolTipText = Galnelio.Sprache.Language.getText(226570)
 
             If IstDachansichtVerfuegbar() Then
                 m_btToolBarDach.Image = New Bitmap(My.Resources._165)
-                m_btToolBarDach.ToolTipText = GetStr(189550)
+                m_btToolBarDach.ToolTipText = Galnelio.Sprache.Language.getText(189550)
             Else
                 ' The separator is hidden together with the button, so the bar does not show a
                 ' divider with nothing beside it.
@@ -141,19 +141,19 @@ Partial Public Class UserMenuDachzeichnung
 
             With menuItemModulAnsicht
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.330.gif"))
-                .ToolTipText = GetStr(226680)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226680)
                 AddHandler .Click, AddressOf menuItemModulAnsicht_Click
             End With
 
             With menuItemGestellsystemAnsicht
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.301.gif"))
-                .ToolTipText = GetStr(226822)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226822)
                 AddHandler .Click, AddressOf menuItemGestellsystemAnsicht_Click
             End With
 
             With menuItemStatikBerechnen
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.397.gif"))
-                .ToolTipText = GetStr(226946)
+                .ToolTipText = Galnelio.Sprache.Language.getText(226946)
                 AddHandler .Click, AddressOf menuItemStatikBerechnen_Click
             End With
 
@@ -165,7 +165,7 @@ Partial Public Class UserMenuDachzeichnung
                     .Visible = True
                     .Enabled = True
                     .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.301.gif"))
-                    .ToolTipText = GetStr(227068)
+                    .ToolTipText = Galnelio.Sprache.Language.getText(227068)
                     AddHandler .Click, AddressOf menuItemNennleistungsvorschlagBerechnen_mit_Akku_Click
                 End With
 
@@ -176,7 +176,7 @@ Partial Public Class UserMenuDachzeichnung
                         .Visible = True
                         .Enabled = True
                         .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.300.gif"))
-                        .ToolTipText = GetStr(227254)
+                        .ToolTipText = Galnelio.Sprache.Language.getText(227254)
                         AddHandler .Click, AddressOf menuItemNennleistungsvorschlagBerechnen_ohne_Akku_Click
                     End With
                 End If
@@ -203,7 +203,7 @@ Partial Public Class UserMenuDachzeichnung
                     .Visible = True
                     .Enabled = True
                     .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.181.png"))
-                    .ToolTipText = GetStr(225350)
+                    .ToolTipText = Galnelio.Sprache.Language.getText(225350)
                     AddHandler .Click, AddressOf menuItemZiegelRaster_Click
                 End With
                 toolStripSeparatorZiegelRaster.Visible = True
@@ -217,7 +217,7 @@ Partial Public Class UserMenuDachzeichnung
                 .Visible = True
                 .Enabled = True
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.252.gif"))
-                .ToolTipText = GetStr(225442)
+                .ToolTipText = Galnelio.Sprache.Language.getText(225442)
                 AddHandler .Click, AddressOf menuItemWindrose_Click
             End With
 

@@ -50,16 +50,16 @@ Partial Public Class UserPVSpeicherFilter
         If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
 
         Dim verschattung15grad As Double = 15
-        ' AuswahlResult(0) must exist; starteAkkuBerechnung checks this before starting the
+        ' Kombination(0) must exist; starteAkkuBerechnung checks this before starting the
         ' worker.
-        Dim erzeugungskurve As List(Of Double) = GetErzeugungslastgang(DirectCast(g_projekt.AuswahlResult(0), Galnelio.Auslegung.Kombination.Data))
+        Dim erzeugungskurve As List(Of Double) = GetErzeugungslastgang(DirectCast(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data))
 
         ' sicherheitshalber nach Änderungen evtl. abbrechen
         If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
 
         ' berechnen der Kombination
         Dim pvspeicherKombi As New Galnelio.Auslegung.Kombination.BerechneAkku(
-                                            g_projekt.AuswahlResult.getKombinationen()(0),
+                                            g_projekt.Kombination.getKombinationen()(0),
                                             erzeugungskurve,
                                             m_gewaehltePVspeicher,
                                             verschattung15grad,
@@ -112,13 +112,13 @@ Partial Public Class UserPVSpeicherFilter
             Next
         End If
 
-        If g_projekt.AuswahlResult.getKombinationen() IsNot Nothing Then
-            If g_projekt.AuswahlResult.getKombinationen().Count > 0 Then
-                If g_projekt.AuswahlResult.getKombinationen()(0) IsNot Nothing Then
+        If g_projekt.Kombination.getKombinationen() IsNot Nothing Then
+            If g_projekt.Kombination.getKombinationen().Count > 0 Then
+                If g_projekt.Kombination.getKombinationen()(0) IsNot Nothing Then
                     If g_projekt.Verbrauch IsNot Nothing Then
                         If g_projekt.Verbrauch.SpeicherDaten IsNot Nothing Then
                             ' The share is a fraction, so 0.42 is stored as 42.
-                            g_projekt.Verbrauch.SpeicherDaten.Eigenverbrauchsanteil = CDec(g_projekt.AuswahlResult.getKombinationen()(0).Eigenverbrauchsanteil * 100)
+                            g_projekt.Verbrauch.SpeicherDaten.Eigenverbrauchsanteil = CDec(g_projekt.Kombination.getKombinationen()(0).Eigenverbrauchsanteil * 100)
                         End If
                     End If
                 End If
@@ -160,8 +160,8 @@ Partial Public Class UserPVSpeicherFilter
 
         If m_gewaehltePVspeicher.Count <= 0 Then Exit Sub
         If Not lastgangGueltig Then Exit Sub
-        If g_projekt.AuswahlResult Is Nothing Then Exit Sub
-        If g_projekt.AuswahlResult(0) Is Nothing Then Exit Sub
+        If g_projekt.Kombination Is Nothing Then Exit Sub
+        If g_projekt.Kombination(0) Is Nothing Then Exit Sub
 
         ' Inputs are taken over before the worker reads g_projekt.
         getMainFrame().uebernehmeEingaben()
@@ -199,11 +199,11 @@ Partial Public Class UserPVSpeicherFilter
     ''' </summary>
     Private Function getMaxStrangSpannung() As Double
         Dim maxSpannung As Double = Double.MinValue ' max. gleichspannung in den Verschaltungen
-        If g_projekt.AuswahlResult Is Nothing Then Return maxSpannung
-        If g_projekt.AuswahlResult(0) Is Nothing Then Return maxSpannung
+        If g_projekt.Kombination Is Nothing Then Return maxSpannung
+        If g_projekt.Kombination(0) Is Nothing Then Return maxSpannung
 
         For Each verschaltung As Galnelio.Auslegung.Verschaltung In
-            DirectCast(g_projekt.AuswahlResult(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
+            DirectCast(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
             If CDbl(verschaltung.Kennwerte.MaxSpannung) > maxSpannung Then
                 maxSpannung = CDbl(verschaltung.Kennwerte.MaxSpannung)
             End If
@@ -215,11 +215,11 @@ Partial Public Class UserPVSpeicherFilter
     ''' </summary>
     Private Function getMaxStrangStrom() As Double
         Dim maxStrom As Double = Double.MinValue ' max. Strom in den Verschaltungen
-        If g_projekt.AuswahlResult Is Nothing Then Return maxStrom
-        If g_projekt.AuswahlResult(0) Is Nothing Then Return maxStrom
+        If g_projekt.Kombination Is Nothing Then Return maxStrom
+        If g_projekt.Kombination(0) Is Nothing Then Return maxStrom
 
         For Each verschaltung As Galnelio.Auslegung.Verschaltung In
-            DirectCast(g_projekt.AuswahlResult(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
+            DirectCast(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
             If CDbl(verschaltung.Kennwerte.MaxStrom) > maxStrom Then
                 maxStrom = CDbl(verschaltung.Kennwerte.MaxStrom)
             End If
