@@ -124,22 +124,22 @@ Partial Public Class UserGeneratorDaten
 
         ' The first active roof type in this order wins. Only Flachdach also sets the
         ' construction, to Betondach.
-        If Me.typFlachdach.isAktiv() = True Then
+        If Me.rbpFlachdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.FLACHDACH
             dachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH
-        ElseIf Me.typPultdach.isAktiv = True Then
+        ElseIf Me.rbpPultdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH
-        ElseIf Me.typSatteldach.isAktiv() = True Then
+        ElseIf Me.rbpSatteldach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.SATTELDACH
-        ElseIf Me.typWalmdach.isAktiv = True Then
+        ElseIf Me.rbpWalmdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.WALMDACH
-        ElseIf Me.typSchleppdach.isAktiv() = True Then
+        ElseIf Me.rbpSchleppdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.SCHLEPPDACH
-        ElseIf Me.typKrueppelwalmdach.isAktiv() = True Then
+        ElseIf Me.rbpKrueppelwalmdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.KRUEPPELWALMDACH
-        ElseIf Me.typDreiecksdach.isAktiv = True Then
+        ElseIf Me.rbpDreieckdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.DREIECKDACH
-        ElseIf Not (Me.typZeltdach.isAktiv OrElse Me.typDreiecksdach.isAktiv OrElse Me.typFlachdach.isAktiv OrElse Me.typMansarddach.isAktiv OrElse Me.typKrueppelwalmdach.isAktiv OrElse Me.typPultdach.isAktiv OrElse Me.typSatteldach.isAktiv OrElse Me.typSchleppdach.isAktiv OrElse Me.typWalmdach.isAktiv) Then
+        ElseIf Not (Me.typZeltdach.isAktiv OrElse Me.rbpDreieckdach.Checked OrElse Me.rbpFlachdach.Checked OrElse Me.typMansarddach.isAktiv OrElse Me.rbpKrueppelwalmdach.Checked OrElse Me.rbpPultdach.Checked OrElse Me.rbpSatteldach.Checked OrElse Me.rbpSchleppdach.Checked OrElse Me.rbpWalmdach.Checked) Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.FASSADE
         End If
 
