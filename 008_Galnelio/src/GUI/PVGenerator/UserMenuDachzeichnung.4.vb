@@ -28,6 +28,16 @@ Partial Class UserMenuDachzeichnung
         Return ModPVscout.getAktiveDachzeichnung()
     End Function
 
+    ''' <summary>Zeigt ein Objekt im Statusmonitor des Hauptfensters.</summary>
+    Private Sub statusMonitorSetObjekt(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
+    End Sub
+
+    ''' <summary>Nimmt die Meldung aus dem Statusmonitor, so wie das Menü sie setzt (STANDARD, ALWAYS).</summary>
+    Private Sub statusMonitorResetObjekt(ByVal p_Message As Galnelio.Controls.StatusMonitor.Message)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, New Galnelio.Controls.StatusMonitor.Objekt(p_Message, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.ALWAYS))
+    End Sub
+
     ''' <summary>
     ''' Sets the Laengs tooltip from the item's Enabled state and shows or clears the matching
     ''' status message. The form must already be set, because its rack system is read without a
