@@ -93,12 +93,12 @@ Partial Public Class UserPVSpeicherFilter
         If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
 
         ' The old list is replaced before filling. If no result list comes back, it stays empty.
-        g_projekt.AuslegungsErgebnisse = New Galnelio.Auslegung.Kombination.DataList
+        g_projekt.AkkuKombinationen = New Galnelio.Auslegung.Kombination.DataList
 
         ' überprüfen, ob Ergebnisse in der Liste vorhanden
         If pvspeicherKombi.GetErgebnisListe(Galnelio.Berechnung.Elektrik.VerbraucherArt.Privatkunde) IsNot Nothing Then
             For Each kombination As Galnelio.Auslegung.Kombination.Data In pvspeicherKombi.GetErgebnisListe(Galnelio.Berechnung.Elektrik.VerbraucherArt.Privatkunde)
-                g_projekt.AuslegungsErgebnisse.AddKombination(kombination, False)
+                g_projekt.AkkuKombinationen.AddKombination(kombination, False)
             Next
             ' Success is set even when the returned list has no entries.
             m_ErfolgreicheAuslegung = True
@@ -107,7 +107,7 @@ Partial Public Class UserPVSpeicherFilter
             ' argument True.
             For Each kombination As Galnelio.Auslegung.Kombination.Data In g_projekt.ManuelleKombinationen.getKombinationen()
                 If kombination.Fixiert Then
-                    g_projekt.AuslegungsErgebnisse.AddKombination(kombination, True)
+                    g_projekt.AkkuKombinationen.AddKombination(kombination, True)
                 End If
             Next
         End If
@@ -138,7 +138,7 @@ Partial Public Class UserPVSpeicherFilter
         If m_ErfolgreicheAuslegung AndAlso Not e.Cancelled Then
             getMainFrame().zeigeSeite("", False)
         Else
-            g_projekt.AuslegungsErgebnisse = New Galnelio.Auslegung.Kombination.DataList
+            g_projekt.AkkuKombinationen = New Galnelio.Auslegung.Kombination.DataList
         End If
     End Sub
 
