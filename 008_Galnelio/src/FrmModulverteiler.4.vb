@@ -20,9 +20,9 @@ Partial Public Class FrmModulverteiler
             .TabIndex = 16
             .Top = 0
             .AllowColumnReorder = True
-            .ColumnHeaderStyle = Windows.Forms.ColumnHeaderStyle.Clickable
+            .ColumnHeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
             .MultiSelect = False
-            .View = Windows.Forms.View.Details
+            .View = System.Windows.Forms.View.Details
             .Font = fontStandardText
             .Columns.Clear()
             Dim colWidth As Integer = CInt(.Width / 35)
@@ -44,7 +44,7 @@ Partial Public Class FrmModulverteiler
             Me.m_aktuelzuEditierenderModulverteiler = Nothing
             Return
         Else
-            For Each modul As Artikel.Modulverteiler In Me.m_ModulverteilerListMelvaTo
+            For Each modul As Galnelio.Artikel.Modulverteiler In Me.m_ModulverteilerListMelvaTo
                 If String.Equals(modul.Bezeichnung, Me.lvListeCopy.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(modul.Id.ToString(), Me.lvListeCopy.SelectedItems(0).SubItems(2).Text) Then
                     Me.m_aktuelzuEditierenderModulverteiler = modul
                     Me.editierenModulverteiler(modul)
@@ -64,16 +64,16 @@ Partial Public Class FrmModulverteiler
     ''' <param name="e"></param>
     Private Sub buExport_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim d As SaveFileDialog
-        Dim exportList As List(Of Artikel.Modulverteiler)
-        Dim FS As IO.FileStream
+        Dim exportList As List(Of Galnelio.Artikel.Modulverteiler)
+        Dim FS As System.IO.FileStream
         Dim Path As String
         Dim res As String
 
         Me.buExport.Enabled = False
-        exportList = New List(Of Artikel.Modulverteiler)
+        exportList = New List(Of Galnelio.Artikel.Modulverteiler)
         If Not Me.lvListeImportExport.SelectedItems Is Nothing Then
             For Each item As System.Windows.Forms.ListViewItem In Me.lvListeImportExport.SelectedItems
-                For Each element As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
+                For Each element As Galnelio.Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
                     If String.Equals(element.Bezeichnung, item.SubItems(1).Text) AndAlso String.Equals(element.Id.ToString(), item.SubItems(2).Text) Then
                         exportList.Add(element)
                     End If
@@ -83,9 +83,9 @@ Partial Public Class FrmModulverteiler
         Path = Folders.Galnelio
 
         d = New SaveFileDialog
-        Dim Fileinfo As IO.FileInfo = New IO.FileInfo(Path)
-        If Not IO.Directory.Exists(Folders.Galnelio) Then
-            IO.Directory.CreateDirectory(Folders.Galnelio)
+        Dim Fileinfo As System.IO.FileInfo = New System.IO.FileInfo(Path)
+        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
+            System.IO.Directory.CreateDirectory(Folders.Galnelio)
         End If
         res = Folders.Galnelio
         d.Title = Me.m_toString("STR_ExportModulverteiler")
@@ -96,7 +96,7 @@ Partial Public Class FrmModulverteiler
             FrmMain.Instance.showWaitCursor()
             FS = Nothing
             Try
-                Serialisation(Of List(Of Artikel.Modulverteiler)).startSerialize(d.FileName, exportList, enumSerialisationType.Binary, False)
+                Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).startSerialize(d.FileName, exportList, enumSerialisationType.Binary, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
             Finally
@@ -117,14 +117,14 @@ Partial Public Class FrmModulverteiler
     ''' <param name="e"></param>
     Private Sub buImport_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim d As OpenFileDialog
-        Dim importList As List(Of Artikel.Modulverteiler)
-        Dim FS As IO.FileStream
-        Dim modul As Artikel.Modulverteiler
+        Dim importList As List(Of Galnelio.Artikel.Modulverteiler)
+        Dim FS As System.IO.FileStream
+        Dim modul As Galnelio.Artikel.Modulverteiler
         Dim countV As Integer
 
-        importList = New List(Of Artikel.Modulverteiler)
-        If Not IO.Directory.Exists(Folders.Galnelio) Then
-            IO.Directory.CreateDirectory(Folders.Galnelio)
+        importList = New List(Of Galnelio.Artikel.Modulverteiler)
+        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
+            System.IO.Directory.CreateDirectory(Folders.Galnelio)
         End If
         d = New OpenFileDialog
         d.InitialDirectory = Folders.Galnelio
@@ -134,7 +134,7 @@ Partial Public Class FrmModulverteiler
             FrmMain.Instance.showWaitCursor()
             FS = Nothing
             Try
-                Serialisation(Of List(Of Artikel.Modulverteiler)).startDeSerialize(d.FileName, importList, enumSerialisationType.Binary, False)
+                Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).startDeSerialize(d.FileName, importList, enumSerialisationType.Binary, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
             Finally
