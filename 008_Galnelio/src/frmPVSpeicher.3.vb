@@ -48,14 +48,14 @@ Partial Public Class FrmPVSpeicher
             Next
         End If
 
-        filename = getBenutzerDatenPfad()
+        filename = getPfadAnwenderDaten()
         saveFile = New SaveFileDialog
         dateiInfo = New FileInfo(filename)
         ' The folder is created so the dialog can open in the user data directory.
-        If Not Directory.Exists(getBenutzerDatenPfad()) Then
-            Directory.CreateDirectory(getBenutzerDatenPfad())
+        If Not Directory.Exists(getPfadAnwenderDaten()) Then
+            Directory.CreateDirectory(getPfadAnwenderDaten())
         End If
-        verzeichnis = getBenutzerDatenPfad()
+        verzeichnis = getPfadAnwenderDaten()
         saveFile.Title = m_toString("")
         saveFile.InitialDirectory = verzeichnis
         saveFile.Filter = m_toString("")
@@ -92,11 +92,11 @@ Partial Public Class FrmPVSpeicher
         Dim counter As Integer
 
         pvSpeicherList = New List(Of PvSpeicher)
-        If Not Directory.Exists(getBenutzerDatenPfad()) Then
-            Directory.CreateDirectory(getBenutzerDatenPfad())
+        If Not Directory.Exists(getPfadAnwenderDaten()) Then
+            Directory.CreateDirectory(getPfadAnwenderDaten())
         End If
         openFile = New OpenFileDialog
-        openFile.InitialDirectory = getBenutzerDatenPfad()
+        openFile.InitialDirectory = getPfadAnwenderDaten()
         openFile.Filter = m_toString("")
 
         If openFile.ShowDialog() = DialogResult.OK Then
