@@ -106,7 +106,7 @@ Partial Public Class FrmPVModule
     Private Sub renamePVModuleWegenKopieren(ByRef p_newPVmodule As PVModul, Optional ByVal p_i As Integer = -1)
         Dim needsNewName As Boolean
         Dim additional As Object
-        additional = "_" & getLanguageString("12-121-0139") & "_"
+        additional = "_" & Galnelio.Sprache.Language.getText("12-121-0139") & "_"
         needsNewName = False
         ' True as soon as the marker is missing from any one of the three texts.
         needsNewName = p_newPVmodule.ArtikelText.Name.IndexOf(additional) = -1 OrElse p_newPVmodule.ArtikelText.Beschreibung.IndexOf(additional) = -1 OrElse p_newPVmodule.Bezeichnung.IndexOf(additional) = -1
@@ -193,7 +193,7 @@ Partial Public Class FrmPVModule
                     zeigePVModul(Nothing)
                 End If
 
-                If ModMsgBox.MsgBox(getLanguageString("12-121-0138"), MsgBoxStyle.YesNo, getLanguageString("12-121-0138"), 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                If ModMsgBox.MsgBox(Galnelio.Sprache.Language.getText("12-121-0138"), MsgBoxStyle.YesNo, Galnelio.Sprache.Language.getText("12-121-0138"), 0UI, 0US, 0) = MsgBoxResult.Yes Then
                     'Entfernen des Artikels aus der Bennutzerliste
                     Me.m_PVModuleListBenutzer.Remove(item)
                     setStatus(m_toString.Invoke("12-121-0143"))

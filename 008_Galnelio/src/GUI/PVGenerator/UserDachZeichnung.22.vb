@@ -145,10 +145,10 @@ Namespace GUI.PVGenerator
                 ' Both messages are built before the comparison and show the limit and the
                 ' measured span rounded to two decimals. They are only added when the limit is
                 ' exceeded.
-                Dim meldungAbschienen As New StatusMonitor.Message(Tr.Global(213754), String.Format(Tr.Global(213844), grenzeAbschienen, Math.Round(maxSpannweiteAbschienen, 2)), Tr.Global(1120), True, Tr.Global(550))
+                Dim meldungAbschienen As New StatusMonitor.Message(Galnelio.Sprache.Language.getText(213754), String.Format(Galnelio.Sprache.Language.getText(213844), grenzeAbschienen, Math.Round(maxSpannweiteAbschienen, 2)), Galnelio.Sprache.Language.getText(1120), True, Galnelio.Sprache.Language.getText(550))
                 Dim statusAbschienen As New StatusMonitor.Objekt(meldungAbschienen, StatusMonitor.Farbe.NOTOK, _
                                                                  StatusMonitor.Show.NOTALWAYS)
-                Dim meldungAufschienen As New StatusMonitor.Message(Tr.Global(213864), String.Format(Tr.Global(213844), grenzeAufschienen, Math.Round(maxSpannweiteAufschienen, 2)), Tr.Global(1120), True, Tr.Global(550))
+                Dim meldungAufschienen As New StatusMonitor.Message(Galnelio.Sprache.Language.getText(213864), String.Format(Galnelio.Sprache.Language.getText(213844), grenzeAufschienen, Math.Round(maxSpannweiteAufschienen, 2)), Galnelio.Sprache.Language.getText(1120), True, Galnelio.Sprache.Language.getText(550))
                 Dim statusAufschienen As New StatusMonitor.Objekt(meldungAufschienen, StatusMonitor.Farbe.NOTOK, _
                                                                   StatusMonitor.Show.NOTALWAYS)
 
@@ -219,7 +219,7 @@ Namespace GUI.PVGenerator
                 ' measured span are on the same scale.
                 Dim grenzeSpannweite As Double = CDbl(eindimensionalesGestellsystem.MaxSpannweite(ausrichtungHorizontal) / 100D)
 
-                Dim meldung As New StatusMonitor.Message(Tr.Global(213754), String.Format(Tr.Global(213844), grenzeSpannweite, Math.Round(maxSpannweite, 2)), Tr.Global(1120), True, Tr.Global(550))
+                Dim meldung As New StatusMonitor.Message(Galnelio.Sprache.Language.getText(213754), String.Format(Galnelio.Sprache.Language.getText(213844), grenzeSpannweite, Math.Round(maxSpannweite, 2)), Galnelio.Sprache.Language.getText(1120), True, Galnelio.Sprache.Language.getText(550))
                 Dim status As New StatusMonitor.Objekt(meldung, StatusMonitor.Farbe.NOTOK, _
                                                        StatusMonitor.Show.NOTALWAYS)
 
