@@ -66,7 +66,7 @@ Partial Public Class FrmPVSpeicher
         Dim istKopie As Boolean
         Dim kopieText As Object
 
-        kopieText = "" & uebersetze("") & ""
+        kopieText = "" & Galnelio.Sprache.Language.getText("") & ""
         istKopie = False
         ' Name is only checked for the marker here; it is never renamed below.
         istKopie = p_newPVspeicher.ArtikelText.Bezeichnung.IndexOf(kopieText) <> -1 _
@@ -121,7 +121,7 @@ Partial Public Class FrmPVSpeicher
                         m_aktuelzuEditierendesPVSpeicher = Nothing
                         zeigePVSpeicherAn(Nothing)
                     End If
-                    If ModMsgBox.MsgBox(uebersetze(""), MsgBoxStyle.YesNo, uebersetze(""), 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                    If ModMsgBox.MsgBox(Galnelio.Sprache.Language.getText(""), MsgBoxStyle.YesNo, Galnelio.Sprache.Language.getText(""), 0UI, 0US, 0) = MsgBoxResult.Yes Then
                         m_PVSpeicherListBenutzer.Remove(pvSelected)
                         setStatus(m_toString(""))
                     End If

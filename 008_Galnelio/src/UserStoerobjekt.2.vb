@@ -9,7 +9,7 @@ Partial Class UserStoerobjekt
         If picSchleppgaube.Checked Then
             tbstoerobjekt9_Aufstaenderung.Visible = True
             tbstoerobjekt10_UEberstand_laenge.Visible = True
-            lblstoerobjekt_Beschreibung.Text = tld.Telvaro.Util.LanguageKey("StoerobjektSchleppgaube")
+            lblstoerobjekt_Beschreibung.Text = Galnelio.Sprache.Language.getText("StoerobjektSchleppgaube")
             tbstoerobjekt11_Kaminabstand.Beschriftung = "Schleppgaube_1"
             tbstoerobjekt9_Aufstaenderung.Beschriftung = "Schleppgaube_2"
             tbstoerobjekt10_UEberstand_laenge.Beschriftung = "Schleppgaube_3"
@@ -50,7 +50,7 @@ Partial Class UserStoerobjekt
             tbstoerobjekt8_Aufstaenderung_Hoehe.Value = 0D
             tbstoerobjekt10_UEberstand_laenge.Value = 1D
             tbstoerobjekt9_Aufstaenderung.Value = 0.6D
-            lblstoerobjekt_Beschreibung.Text = tld.Telvaro.Util.LanguageKey("StoerobjektKamin")
+            lblstoerobjekt_Beschreibung.Text = Galnelio.Sprache.Language.getText("StoerobjektKamin")
             LoadTextBoxes()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjektKamin", True, True)
         Else
@@ -74,7 +74,7 @@ Partial Class UserStoerobjekt
             tbstoerobjekt8_Aufstaenderung_Hoehe.Value = 0D
             tbstoerobjekt10_UEberstand_laenge.Value = 1D
             tbstoerobjekt9_Aufstaenderung.Value = 0.6D
-            lblstoerobjekt_Beschreibung.Text = tld.Telvaro.Util.LanguageKey("StoerobjektQuader")
+            lblstoerobjekt_Beschreibung.Text = Galnelio.Sprache.Language.getText("StoerobjektQuader")
             LoadTextBoxes()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjektQuader", True, True)
         Else
@@ -99,7 +99,7 @@ Partial Class UserStoerobjekt
             ' The field numbered 9 stays hidden for this type but is still zeroed, so a value left
             ' by a previous type cannot linger.
             tbstoerobjekt9_Aufstaenderung.Value = 0D
-            lblstoerobjekt_Beschreibung.Text = tld.Telvaro.Util.LanguageKey("StoerobjektRundkamin")
+            lblstoerobjekt_Beschreibung.Text = Galnelio.Sprache.Language.getText("StoerobjektRundkamin")
             LoadTextBoxes()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjektRundkamin", True, True)
         Else
@@ -125,7 +125,7 @@ Partial Class UserStoerobjekt
             ' value from a previous type remains.
             tbstoerobjekt10_UEberstand_laenge.Value = 0D
             tbstoerobjekt9_Aufstaenderung.Value = 1.2D
-            lblstoerobjekt_Beschreibung.Text = tld.Telvaro.Util.LanguageKey("StoerobjektDachfenster")
+            lblstoerobjekt_Beschreibung.Text = Galnelio.Sprache.Language.getText("StoerobjektDachfenster")
             LoadTextBoxes()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjektDachfenster", True, True)
         Else
@@ -146,7 +146,7 @@ Partial Class UserStoerobjekt
         If picStoerobjekt1.Checked Then
             nudStoerobjekt_Lage1.Value = 1D
             nudStoerobjekt_Lage2.Value = 1D
-            lblstoerobjekt_Lage.Text = tld.Telvaro.Util.LanguageKey("StoerobjektLage")
+            lblstoerobjekt_Lage.Text = Galnelio.Sprache.Language.getText("StoerobjektLage")
             ' This runs after both counters are reset, so it checks the reset values and not the
             ' old ones.
             complete_check()
@@ -158,7 +158,7 @@ Partial Class UserStoerobjekt
         If picStoerobjekt2.Checked Then
             nudStoerobjekt_Lage1.Value = 1D
             nudStoerobjekt_Lage2.Value = 1D
-            lblstoerobjekt_Lage.Text = tld.Telvaro.Util.LanguageKey("StoerobjektLage")
+            lblstoerobjekt_Lage.Text = Galnelio.Sprache.Language.getText("StoerobjektLage")
             complete_check()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjekt2", True, True)
         End If
@@ -168,7 +168,7 @@ Partial Class UserStoerobjekt
         If picStoerobjekt3.Checked Then
             nudStoerobjekt_Lage1.Value = 1D
             nudStoerobjekt_Lage2.Value = 1D
-            lblstoerobjekt_Lage.Text = tld.Telvaro.Util.LanguageKey("StoerobjektLage")
+            lblstoerobjekt_Lage.Text = Galnelio.Sprache.Language.getText("StoerobjektLage")
             complete_check()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QTStoerobjekt3", True, True)
         End If
