@@ -51,16 +51,16 @@ Partial Public Class FrmPVModule
         ' With tooltips off, nothing is set and any tooltips already on the fields stay as they
         ' are.
         If m_ToolTipsEin = True Then
-            PVmoduleKonfigurationTextbox.ToolTip(Galnelio.Sprache.Language.getText(83908))
+            PVmoduleKonfigurationTextbox.setToolTip(Galnelio.Sprache.Language.getText(83908))
         Else
             Exit Sub
         End If
 
-        PVmoduleIsTextbox.ToolTip(String.Format(Galnelio.Sprache.Language.getText(80730), 0.000107D, 0.07D))
-        PVmodulesollTextbox.ToolTip(String.Format(Galnelio.Sprache.Language.getText(80786), 0.000107D, 0.07D))
+        PVmoduleIsTextbox.setToolTip(String.Format(Galnelio.Sprache.Language.getText(80730), 0.000107D, 0.07D))
+        PVmodulesollTextbox.setToolTip(String.Format(Galnelio.Sprache.Language.getText(80786), 0.000107D, 0.07D))
 
-        PVmoduleWirkungsgradTextbox.ToolTip(String.Format(Galnelio.Sprache.Language.getText(80840), -0.8D, 0D))
-        PVmoduleVormontiertTextbox.ToolTip(String.Format(Galnelio.Sprache.Language.getText(83950), -0.8D, 0D))
+        PVmoduleWirkungsgradTextbox.setToolTip(String.Format(Galnelio.Sprache.Language.getText(80840), -0.8D, 0D))
+        PVmoduleVormontiertTextbox.setToolTip(String.Format(Galnelio.Sprache.Language.getText(83950), -0.8D, 0D))
 
     End Sub
 
