@@ -37,7 +37,7 @@ Namespace GUI.PVGenerator
         Private Sub KlemmenEinlagigFehlerhafteModuleAufVerlaengernPruefen(ByVal p_artDK As Galnelio.Typ.Dachkonstruktion, ByVal p_SchienenbreiteEindimensional_m As Decimal, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal outofroof As System.Drawing.Region)
 
             Dim dzn As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(Me.Dachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
-            ' While this stays True, the grouping below always keys modules by PositionYmm.
+            ' While this stays True, the grouping below always keys modules by PositionInMM.Y.
             Dim vertikalAusrichtung As Boolean = True
 
             'Map: Key:Bezugsdistanz zur Haltekante; Value: Liste der PV-Module in der Bezugsspalte / reihe
@@ -56,15 +56,15 @@ Namespace GUI.PVGenerator
             For Each loseKlemme As Galnelio.Dachzeichnung.Controls.PVModul In Me.RoofElemente.ListePVModule
 
                 If vertikalAusrichtung = False Then
-                    If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionXmm) = False Then
-                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionXmm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
+                    If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionInMM.X) = False Then
+                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionInMM.X, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                     End If
-                    PVreihenLUTloseKlemmen(loseKlemme.PositionXmm).Add(loseKlemme)
+                    PVreihenLUTloseKlemmen(loseKlemme.PositionInMM.X).Add(loseKlemme)
                 Else
-                    If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionYmm) = False Then
-                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionYmm, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
+                    If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionInMM.Y) = False Then
+                        PVreihenLUTloseKlemmen.Add(loseKlemme.PositionInMM.Y, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                     End If
-                    PVreihenLUTloseKlemmen(loseKlemme.PositionYmm).Add(loseKlemme)
+                    PVreihenLUTloseKlemmen(loseKlemme.PositionInMM.Y).Add(loseKlemme)
                 End If
                 ' Resetting here means a module checked in an earlier run cannot keep a stale
                 ' extension option.
@@ -82,7 +82,7 @@ Namespace GUI.PVGenerator
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search uses the first module's X for every open-left module of
                             ' the row, not PVm's own position.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionXmm, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionInMM.X, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -94,8 +94,8 @@ Namespace GUI.PVGenerator
                                     ' The rail is stretched only for a gap above 3 to the
                                     ' structure's left edge, and by 90% of that gap. Example:
                                     ' module at 1000, edge at 900, gap 100, deltaX 90.
-                                    If (PVm.PositionXmm - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
-                                        deltaX = CSng((PVm.PositionXmm - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) * 0.9)
+                                    If (PVm.PositionInMM.X - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
+                                        deltaX = CSng((PVm.PositionInMM.X - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) * 0.9)
                                         positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante - deltaX), CSng(s.obereKante * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width + deltaX) * 10), CSng(s.Height * 10))
                                         simLast = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
@@ -127,7 +127,7 @@ Namespace GUI.PVGenerator
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search X is shifted by the rail width times 100. Example: width
                             ' 0.04 gives 4 units.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionXmm - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionInMM.X - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -137,8 +137,8 @@ Namespace GUI.PVGenerator
                                 For Each s As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(PVm)
                                     ' Gap to the structure's right edge. Example: module at 1000,
                                     ' edge at 950, gap 50, deltaX 45.
-                                    If (PVm.PositionXmm - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
-                                        deltaX = CSng((PVm.PositionXmm - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) * 0.9)
+                                    If (PVm.PositionInMM.X - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
+                                        deltaX = CSng((PVm.PositionInMM.X - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) * 0.9)
                                         positionModulEnde = New System.Drawing.PointF(CSng(s.rechteKante + deltaX), CSng(s.obereKante * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width + deltaX) * 10), CSng(s.Height * 10))
                                     Else
@@ -164,8 +164,8 @@ Namespace GUI.PVGenerator
                         If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
-                            ' Unlike the vertical case, this uses the module's own PositionYmm.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionYmm, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            ' Unlike the vertical case, this uses the module's own PositionInMM.Y.
+                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionInMM.Y, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -175,8 +175,8 @@ Namespace GUI.PVGenerator
                                 For Each s As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(PVm)
                                     ' Gap to the structure's lower edge, with the same threshold
                                     ' of 3 and the same factor of 0.9 as the vertical case.
-                                    If (PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
-                                        deltaY = CSng((PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
+                                    If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
+                                        deltaY = CSng((PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
                                         positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.Y0 - deltaY))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng((s.Height + deltaY) * 10))
                                     Else
@@ -189,7 +189,7 @@ Namespace GUI.PVGenerator
                                         ' The gap test is repeated here. A rail that passes with
                                         ' an unstretched rectangle (gap 3 or less) still ends the
                                         ' loop without setting an option.
-                                        If (PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
+                                        If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
                                             ' This open-top pass also stores Unten, the same value
                                             ' as the open-bottom pass below.
                                             PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Unten
@@ -208,7 +208,7 @@ Namespace GUI.PVGenerator
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' Shifted by the rail width times 100, as on the right-end search.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionYmm - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionInMM.Y - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -216,8 +216,8 @@ Namespace GUI.PVGenerator
                                 Dim simLastGroesse As System.Drawing.SizeF
                                 Dim deltaY As Single
                                 For Each s As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(PVm)
-                                    If (PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
-                                        deltaY = CSng((PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
+                                    If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
+                                        deltaY = CSng((PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
                                         positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.obereKante * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng((s.Height + deltaY) * 10))
                                     Else
@@ -230,7 +230,7 @@ Namespace GUI.PVGenerator
 
                                         ' As in the open-top pass, only a gap above 3 records an
                                         ' option, and a pass without it still stops at this rail.
-                                        If (PVm.PositionYmm - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
+                                        If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
                                             PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Unten
 
                                         End If
