@@ -77,7 +77,7 @@ Namespace GUI.PVGenerator
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Only a module with no neighbour to its left is an open end. Inner
                         ' modules stay nichtVerlaengerbar.
-                        If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
+                        If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search uses the first module's X for every open-left module of
@@ -122,7 +122,7 @@ Namespace GUI.PVGenerator
                     '**********hiessen überall schiene0.linkeKante, nach Verlängerung nach rechts zeigt Schiene aber nach links,deswegen immer: rechteKante !!!****************************************
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Same check as above, for modules with no neighbour to the right.
-                        If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
+                        If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search X is shifted by the rail width times 100. Example: width
@@ -161,7 +161,7 @@ Namespace GUI.PVGenerator
                 ElseIf Me.RoofElemente.ListeSchienen(0).isHorizontal = True Then
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' For horizontal rails, the open end is a module with nothing above it.
-                        If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
+                        If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' Unlike the vertical case, this uses the module's own PositionInMM.Y.
@@ -204,7 +204,7 @@ Namespace GUI.PVGenerator
                     Next
 
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
-                        If PVDachzeichnung.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, PVm, PVDachzeichnung.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
+                        If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' Shifted by the rail width times 100, as on the right-end search.

@@ -96,19 +96,19 @@ Namespace GUI.PVGenerator
             SchienenspannweitenHerstellerUebergreifendPruefen(pruefungOk, listMessages, p_re)
 
             'Haken pro Quadratmeter pruefen
-            If TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
+            If TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
                 HakenProQmPruefenRALLATIX(pruefungOk, listMessages)
-            ElseIf TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig _
-                OrElse TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem _
-                OrElse TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then
+            ElseIf TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig _
+                OrElse TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem _
+                OrElse TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then
                 HakenProQmPruefenCalnovia(pruefungOk, listMessages)
-            ElseIf TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Lanvotra.EinlagigesKlemmsystem _
-                OrElse TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Lanvotra.ZweilagigesKlemmsystem Then
+            ElseIf TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Lanvotra.EinlagigesKlemmsystem _
+                OrElse TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Lanvotra.ZweilagigesKlemmsystem Then
                 HakenProQmPruefenLanvotra(pruefungOk, listMessages)
-            ElseIf TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.IXRATEC.ReLayEinlagig Then
+            ElseIf TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.IXRATEC.ReLayEinlagig Then
                 HakenProQmPruefenIxratec(pruefungOk, listMessages)
-            ElseIf TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Zenlalio.Einlagig _
-                OrElse TypeOf CurrentDachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Zenlalio.Zweilagig Then
+            ElseIf TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Zenlalio.Einlagig _
+                OrElse TypeOf Me.DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Zenlalio.Zweilagig Then
                 HakenProQmPruefenZenlalio(pruefungOk, listMessages)
             End If
 
