@@ -26,25 +26,25 @@ Namespace GUI.PVGenerator
 
             'Gestellsysteme ohne Pruefung
             If TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
-                ' Velterex is matched by type, the other systems by comparing their name string.
+                ' Velterex is matched by type, the other systems by their catalogue type (GestellsystemManager.getGestellsystemTyp).
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.CALNOVIA_SINGLEFIX Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.CALNOVIA_SINGLEFIX Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.LANVOTRA_PLAN Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.LANVOTRA_PLAN Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.OBROTOR_TRAPEZ_HF Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.OBROTOR_TRAPEZ_HF Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.OBROTOR_TRAPEZ_QF Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.OBROTOR_TRAPEZ_QF Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ Then
                 Return True
-            ElseIf DatenDachzeichnung.Gestellsystem.ToString = GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS Then
+            ElseIf GestellsystemManager.getGestellsystemTyp(DatenDachzeichnung.BaseGestellsystem) = GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS Then
                 Return True
             End If
 
