@@ -77,7 +77,7 @@ Partial Public Class UserDachZeichnung
         End If
 
         'SelraRio
-        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.SelraRio AndAlso String.Equals(daten.Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.SELRARIO_MIRALUX3_AUFSTAENDERUNG_OSTWEST) Then
+        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.SelraRio AndAlso PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(daten.BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.SELRARIO_MIRALUX3_AUFSTAENDERUNG_OSTWEST Then
             Dim zuKlein As Boolean = False
             Dim zuGross As Boolean = False
 
@@ -146,7 +146,7 @@ Partial Public Class UserDachZeichnung
         ' four checks at the end still run for it.
         If daten.Gestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Velterex Then
             'Gestellsystem passt nicht
-            If Me.Dach.Data IsNot Nothing AndAlso Not String.Equals(daten.Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
+            If Me.Dach.Data IsNot Nothing AndAlso Not (PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(daten.BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
                 Dim gestellsystemPasstNicht As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_GESTELLSYSTEMPASSENNICHT, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The mismatch warning needs modules but no rails, an unlocked roof, a maker other
                 ' than Welvotia, and the rack check turned on in the settings. If any of these
@@ -210,7 +210,7 @@ Partial Public Class UserDachZeichnung
 
             Dim moduleNichtVerlaengerbar As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_MODULE_NICHT_VERLAENGERBAR, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' With LanvotraPlan the warning is neither added nor removed.
-            If Not String.Equals(CType(Me.Dach.Data, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Name, PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN) Then
+            If Not (PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(CType(Me.Dach.Data, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN) Then
                 If nichtVerlaengerbar.Count > 0 Then
                     Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(moduleNichtVerlaengerbar)
                 Else
