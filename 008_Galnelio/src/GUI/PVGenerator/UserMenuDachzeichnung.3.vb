@@ -161,7 +161,7 @@ Partial Public Class UserMenuDachzeichnung
             If IstAkkuVerfuegbar() AndAlso ModPVscout.g_projekt.Lastgangprofil <> String.Empty AndAlso ModPVscout.g_projekt.Lastgangprofil <> ModAllgemein.LastgangTyp.Keiner.ToString() Then
                 ' The battery proposal needs the battery feature and a load profile that is
                 ' neither empty nor LastgangTyp.Keiner.
-                With menuItemNennleistungsvorschlagBerechnen_mit_Akku
+                With tsmiNennleistungsvorschlagMitAkku
                     .Visible = True
                     .Enabled = True
                     .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.301.gif"))
@@ -172,7 +172,7 @@ Partial Public Class UserMenuDachzeichnung
                 ' The proposal without battery also needs its own feature check. If that check
                 ' fails, the item keeps its designer visibility and gets no handler.
                 If IstNennleistungsvorschlagVerfuegbar() Then
-                    With menuItemNennleistungsvorschlagBerechnen_ohne_Akku
+                    With tsmiNennleistungsvorschlagOhneAkku
                         .Visible = True
                         .Enabled = True
                         .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.300.gif"))
@@ -182,8 +182,8 @@ Partial Public Class UserMenuDachzeichnung
                 End If
             Else
                 ' Hidden items keep their designer state. No handler is attached here.
-                menuItemNennleistungsvorschlagBerechnen_ohne_Akku.Visible = False
-                menuItemNennleistungsvorschlagBerechnen_mit_Akku.Visible = False
+                tsmiNennleistungsvorschlagOhneAkku.Visible = False
+                tsmiNennleistungsvorschlagMitAkku.Visible = False
             End If
 
             ' This runs after the block above, so it can hide items that the block just showed.
@@ -191,29 +191,29 @@ Partial Public Class UserMenuDachzeichnung
             ' 3500 keeps the items visible. The click handlers stay attached while the items are
             ' hidden.
             If ModPVscout.g_projekt.GesamtNennleistungkWp <= 0 AndAlso ModPVscout.g_projekt.Jahresverbrauch <= 0 Then
-                menuItemNennleistungsvorschlagBerechnen_ohne_Akku.Visible = False
-                menuItemNennleistungsvorschlagBerechnen_mit_Akku.Visible = False
+                tsmiNennleistungsvorschlagOhneAkku.Visible = False
+                tsmiNennleistungsvorschlagMitAkku.Visible = False
             End If
 
             ' Ziegelraster
             If IstZiegelrasterVerfuegbar() AndAlso IstFreigeschaltet(AktiveLizenz()) Then
                 ' The tile grid needs the feature and an unlocked active licence. If either check
                 ' fails, the item and its separator are hidden.
-                With menuItemZiegelRaster
+                With tsmiZiegelRaster
                     .Visible = True
                     .Enabled = True
                     .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.181.png"))
                     .ToolTipText = Galnelio.Sprache.Language.getText(225350)
                     AddHandler .Click, AddressOf menuItemZiegelRaster_Click
                 End With
-                toolStripSeparatorZiegelRaster.Visible = True
+                menuItemSeparatorZiegelraster.Visible = True
             Else
-                menuItemZiegelRaster.Visible = False
-                toolStripSeparatorZiegelRaster.Visible = False
+                tsmiZiegelRaster.Visible = False
+                menuItemSeparatorZiegelraster.Visible = False
             End If
 
             ' The wind rose is always shown, with no feature or licence check.
-            With menuItemWindrose
+            With tsmiWindrose
                 .Visible = True
                 .Enabled = True
                 .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.252.gif"))

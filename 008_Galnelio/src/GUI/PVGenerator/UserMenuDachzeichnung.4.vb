@@ -14,8 +14,8 @@ Partial Class UserMenuDachzeichnung
         ' Other roof types keep the view entries. This method never sets them visible again.
         If getUserMenuDachzeichnungForm.Dachart = Galnelio.Typ.Dachart.FASSADE Then
             Me.menuItemAnsicht.Visible = False
-            Me.menuItemAnsichtGestellsystem.Visible = False
-            Me.menuItemAnsichtModul.Visible = False
+            Me.menuItemGestellsystemAnsicht.Visible = False
+            Me.menuItemModulAnsicht.Visible = False
             Me.menuItemAnsichtSeite.Visible = False
             Me.toolStripSeparatorAnsicht1.Visible = False
             Me.toolStripSeparatorAnsicht2.Visible = False

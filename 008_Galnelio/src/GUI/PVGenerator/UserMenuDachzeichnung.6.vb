@@ -62,7 +62,7 @@ Partial Public Class UserMenuDachzeichnung
         ' abbrechen is not read after the handlers return.
         RaiseEvent eventMenuDachzeichnungZiegelRaster(p_sender, p_e, abbrechen)
         ' The item text is cleared after every click, regardless of what the handlers did.
-        Me.menuItemZiegelRaster.Text = ""
+        Me.tsmiZiegelRaster.Text = ""
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
@@ -189,11 +189,11 @@ Partial Public Class UserMenuDachzeichnung
         ' This block runs last, so the visibility of menuItemImportFromLastgangDetektor is decided
         ' here by the tile grid licence, whatever the load profile block set before.
         If ModPVscout.istDachzeichnungLizenziert() AndAlso ModPVscout.getLizenz().ZiegelRasterFreigeschaltet Then
-            Me.menuItemZiegelRaster.Visible = True
-            Me.menuItemZiegelRaster.Enabled = True
+            Me.tsmiZiegelRaster.Visible = True
+            Me.tsmiZiegelRaster.Enabled = True
             Me.menuItemImportFromLastgangDetektor.Visible = True
         Else
-            Me.menuItemZiegelRaster.Visible = False
+            Me.tsmiZiegelRaster.Visible = False
             Me.menuItemImportFromLastgangDetektor.Visible = False
         End If
     End Sub
