@@ -31,10 +31,10 @@ Partial Public Class FrmPVSpeicher
                 Me.txtNotiz.Text = .Notiz
                 Me.txtFreitext.Text = .Freitext
 
-                If .Nutzenergie <> 0 Then
+                If .Nutzkapazitaet <> 0 Then
                     ' Depth of discharge in percent is usable energy over a hundredth of capacity,
                     ' e.g. 8000 / (10000 / 100) = 80. Zero usable energy shows 100.
-                    Me.txtEntladetiefe.Text = CStr(.Nutzenergie / (.Kapazitaet / 100))
+                    Me.txtEntladetiefe.Text = CStr(.Nutzkapazitaet / (.Kapazitaet / 100))
                 Else
                     Me.txtEntladetiefe.Text = CStr(100)
                 End If
@@ -43,15 +43,15 @@ Partial Public Class FrmPVSpeicher
                 Me.txtArtikelNr.Maske = Enums.Maske.Text
 
                 'Wirkungsgrad
-                Me.txtWirkungsgradLaden.Text = CStr(.WirkungsgradLaden * 100)
-                Me.txtWirkungsgradEntladen.Text = CStr(.WirkungsgradEntladen * 100)
+                Me.txtWirkungsgradLaden.Text = CStr(.Ladewirkungsgrad * 100)
+                Me.txtWirkungsgradEntladen.Text = CStr(.Entladewirkungsgrad * 100)
 
                 ' Capacity is shown divided by 1000, e.g. 10000 becomes 10.
                 Me.txtKapazitaet.Text = CStr(.Kapazitaet / 1000)
 
                 'Lebensdauer
                 Me.txtLebensdauer.Text = CStr(.Lebensdauer)
-                Me.txtJahresgarantie.Text = CStr(.Jahresgarantie)
+                Me.txtJahresgarantie.Text = CStr(.Garantie)
 
                 ' Only a positive limit other than Decimal.MaxValue and 9999 counts as set.
                 ' Otherwise the checkbox is cleared, the field is disabled and shows 0.
@@ -80,9 +80,9 @@ Partial Public Class FrmPVSpeicher
 
                 Me.labSchreibschutz.Checked = .Schreibschutz
                 Me.labFreigabe.Checked = .Freigabe
-                Me.chkNotstrom.Checked = .Notstrom
+                Me.chkNotstrom.Checked = .Ersatzstrom
                 Me.chkPvLadung.Checked = .PvLadung
-                Me.chkInselbetrieb.Checked = .Inselbetrieb
+                Me.chkInselbetrieb.Checked = .Inselfaehig
                 Me.chkDreiphasig.Checked = .Dreiphasig
 
                 tmpStromwertentscheidung = Typ.Entscheidung.JA
