@@ -163,7 +163,7 @@ Partial Public Class FrmModulverteiler
                 ' The selected row is matched by article number (column 1) and manufacturer name
                 ' (column 2). Only the first matching entry is copied.
                 If String.Equals(mW.ArtNr, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
-                   String.Equals(mW.Hersteller.Name, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
+                   String.Equals(mW.Hersteller, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
 
                     ''create a copy of a modulverteiler
                     Dim newModulverteiler As Artikel.Modulverteiler = CType(mW.Clone(), Artikel.Modulverteiler)
@@ -230,7 +230,7 @@ Partial Public Class FrmModulverteiler
                 ' The selected row is matched by article number (column 1) and manufacturer name
                 ' (column 2). Only the first matching entry is removed.
                 If String.Equals(mW.ArtNr, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
-                   String.Equals(mW.Hersteller.Name, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
+                   String.Equals(mW.Hersteller, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
 
                     ' Clear the editor when the removed entry is the one being edited, so no
                     ' removed entry stays on display.

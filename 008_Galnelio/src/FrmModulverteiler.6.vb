@@ -10,7 +10,7 @@ Partial Public Class FrmModulverteiler
             For Each z_Modul As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
                 ' A row is matched by designation in column 1 and manufacturer name in column 2,
                 ' and the first match wins.
-                If Object.Equals(z_Modul.Bezeichnung, Me.dgvArtikel.SelectedRows(0).Cells(1).Value) AndAlso Object.Equals(z_Modul.Hersteller.Name, Me.dgvArtikel.SelectedRows(0).Cells(2).Value) Then
+                If Object.Equals(z_Modul.Bezeichnung, Me.dgvArtikel.SelectedRows(0).Cells(1).Value) AndAlso Object.Equals(z_Modul.Hersteller, Me.dgvArtikel.SelectedRows(0).Cells(2).Value) Then
                     Me.m_aktuelzuEditierenderModulverteiler = z_Modul
                     Me.schreibeWerte(z_Modul)
                     Me.userRegisterkarten.aktiviereRegisterkarte("")

@@ -67,7 +67,7 @@ Partial Public Class FrmPVModule
                 For Each pvModule As PVModul In m_PVModuleListMelvaTo
                     ' A row matches a module by user name (column 1) and manufacturer name (column
                     ' 2). The first match wins.
-                    If String.Equals(pvModule.BenutzerName, lvListeCopy.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(pvModule.Hersteller.Name, lvListeCopy.SelectedItems(0).SubItems(2).Text) Then
+                    If String.Equals(pvModule.BenutzerName, lvListeCopy.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(pvModule.Hersteller, lvListeCopy.SelectedItems(0).SubItems(2).Text) Then
                         ' Edits go to a clone, so the other user's module in m_PVModuleListMelvaTo is
                         ' never changed.
                         neuesModul = CType(pvModule.Clone(), PVModul)
@@ -112,7 +112,7 @@ Partial Public Class FrmPVModule
                 For Each pvModul As PVModul In m_PVModuleListBenutzer
                     ' Same match rule as the copy list. Exit For takes at most one module per
                     ' selected row.
-                    If String.Equals(pvModul.BenutzerName, item.SubItems(1).Text) AndAlso String.Equals(pvModul.Hersteller.Name, item.SubItems(2).Text) Then
+                    If String.Equals(pvModul.BenutzerName, item.SubItems(1).Text) AndAlso String.Equals(pvModul.Hersteller, item.SubItems(2).Text) Then
                         export.Add(pvModul)
                         Exit For
                     End If

@@ -145,7 +145,7 @@ Partial Public Class FrmPVModule
         ' The row is matched on Bezeichnung (column 1) and the maker name (column 2), and only the
         ' first match is copied.
         For Each item As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
-            If String.Equals(item.Bezeichnung, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(item.Hersteller.Name, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(item.Bezeichnung, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(item.Hersteller, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 newPvModule = DirectCast(item.Clone, Galnelio.Artikel.PVModul)
                 renamePVModuleWegenKopieren(newPvModule, -1)
                 ' The clone gets a new ID only when existiertPVModul reports it as already

@@ -29,9 +29,9 @@ Partial Public Class FrmPVModule
             For Each MelvaToModul As PVModul In Me.m_PVModuleListMelvaTo
                 ' gleiche Artikelnummer und gleicher Hersteller
                 If String.Equals(MelvaToModul.Artikelnummer, p_BenutzerModul.Artikelnummer) Then
-                    If String.Equals(MelvaToModul.Hersteller.Name, p_BenutzerModul.Hersteller.Name) Then
+                    If String.Equals(MelvaToModul.Hersteller, p_BenutzerModul.Hersteller) Then
                         bVorhanden = True
-                    ElseIf String.Equals(MelvaToModul.Hersteller.Kurzname, p_BenutzerModul.Hersteller.Name) Then
+                    ElseIf String.Equals(MelvaToModul.Hersteller.Kurzname, p_BenutzerModul.Hersteller) Then
                         bVorhanden = True
                     End If
                 End If

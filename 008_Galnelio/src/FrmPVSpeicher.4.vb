@@ -27,7 +27,7 @@ Partial Public Class FrmPVSpeicher
             ' is taken.
             For Each pvSelected In m_PVSpeicherListBenutzer
                 If pvSelected.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSelected.Hersteller.Name = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                    AndAlso pvSelected.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
 
                     pvCopy = CType(pvSelected.Clone(), PvSpeicher)
 
@@ -157,7 +157,7 @@ Partial Public Class FrmPVSpeicher
             Dim pvSpeicherEintrag As PvSpeicher
             For Each pvSpeicherEintrag In m_PVSpeicherListBenutzer
                 If pvSpeicherEintrag.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSpeicherEintrag.Hersteller.Name = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                    AndAlso pvSpeicherEintrag.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
 
                     m_aktuelzuEditierendesPVSpeicher = pvSpeicherEintrag
                     Call zeigePVSpeicherAn(pvSpeicherEintrag)

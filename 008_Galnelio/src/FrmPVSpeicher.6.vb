@@ -21,7 +21,7 @@ Partial Public Class FrmPVSpeicher
         If p_zuEditierendesPvSpeicher IsNot Nothing Then
             With p_zuEditierendesPvSpeicher
                 Me.txtArtikelNr.Text = CStr(.Artikelnummer)
-                Me.txtHersteller.Text = CStr(.Hersteller.Name)
+                Me.txtHersteller.Text = CStr(.Hersteller)
                 Me.txtSerie.Text = CStr(.Hersteller.Serie)
                 Me.txtArtikelNr.ReadOnly = False
 

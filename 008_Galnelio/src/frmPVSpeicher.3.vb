@@ -37,7 +37,7 @@ Partial Public Class FrmPVSpeicher
                 ' notice.
                 For Each pvSpeicher As PvSpeicher In m_PVSpeicherListBenutzer
                     If String.Equals(pvSpeicher.Bezeichnung, item.SubItems(1).Text) Then
-                        If String.Equals(pvSpeicher.Hersteller.Name, item.SubItems(2).Text) Then
+                        If String.Equals(pvSpeicher.Hersteller, item.SubItems(2).Text) Then
                             pvListe.Add(pvSpeicher)
                             ' This leaves only the inner loop, so the remaining selected rows are
                             ' still processed.
