@@ -65,15 +65,15 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
             For Each modul As Galnelio.Artikel.PVModul In modlist
 
                 ' Modules without a manufacturer name are not listed.
-                If Not String.IsNullOrEmpty(modul.getHersteller.getHerstellerBezeichnung) Then
+                If Not String.IsNullOrEmpty(modul.getHersteller) Then
 
-                    If Not modul.getHersteller.getHerstellerBezeichnung = "" Then
+                    If Not modul.getHersteller = "" Then
 
                         ' The Hashtable is keyed by manufacturer name, so each name is listed
                         ' once, with the Hersteller object of its first module.
-                        If Not modulratio.Contains(modul.getHersteller.getHerstellerBezeichnung) Then
+                        If Not modulratio.Contains(modul.getHersteller) Then
 
-                            modulratio.Add(modul.getHersteller.getHerstellerBezeichnung, Nothing)
+                            modulratio.Add(modul.getHersteller, Nothing)
                             cmbHersteller.Items.Add(modul.getHersteller)
 
                         End If
