@@ -71,8 +71,8 @@ Partial Public Class UserModulfeld
     Private Sub initRadioButton()
         ' The captions are looked up by translation key each time this runs, so they show the
         ' language that is active at that moment.
-        Me.rbHochformat.RadioboxTypeName = Galnelio.Language.getString(TranslationKey.hochformat)
-        Me.rbQuerformat.RadioboxTypeName = Galnelio.Language.getString(TranslationKey.querformat)
+        Me.rbHochformat.RadioboxTypeName = Galnelio.Sprache.Language.getText(TranslationKey.hochformat)
+        Me.rbQuerformat.RadioboxTypeName = Galnelio.Sprache.Language.getText(TranslationKey.querformat)
     End Sub
 
 #End Region
