@@ -172,7 +172,7 @@ Partial Public Class FrmAuswahlModul
             Me.DialogResult = buFrmBaseOk.DialogResult
         Else
             CloseByOK = False
-            ModMsgBox.MsgBox(CStr(LT("")), MsgBoxStyle.Critical, "", 0, 0, 0)
+            ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Language.getText("")), MsgBoxStyle.Critical, "", 0, 0, 0)
         End If
 
         ' Runs whether or not a valid module was chosen; TryCast then passes Nothing.
