@@ -14,13 +14,28 @@ Partial Class UserMenuDachzeichnung
         ' Other roof types keep the view entries. This method never sets them visible again.
         If getUserMenuDachzeichnungForm.Dachart = Galnelio.Typ.Dachart.FASSADE Then
             Me.menuItemAnsicht.Visible = False
-            Me.menuItemAnsichtGestellsystem.Visible = False
-            Me.menuItemAnsichtModul.Visible = False
+            Me.menuItemGestellsystemAnsicht.Visible = False
+            Me.menuItemModulAnsicht.Visible = False
             Me.menuItemAnsichtSeite.Visible = False
             Me.toolStripSeparatorAnsicht1.Visible = False
             Me.toolStripSeparatorAnsicht2.Visible = False
             Me.toolStripSeparatorAnsicht3.Visible = False
         End If
+    End Sub
+
+    ''' <summary>Die Dachzeichnung, auf der das Menü arbeitet (das aktive Dach); Nothing ohne Dach.</summary>
+    Private Function getUserMenuDachzeichnungForm() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Return ModPVscout.getAktiveDachzeichnung()
+    End Function
+
+    ''' <summary>Zeigt ein Objekt im Statusmonitor des Hauptfensters.</summary>
+    Private Sub statusMonitorSetObjekt(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
+    End Sub
+
+    ''' <summary>Nimmt die Meldung aus dem Statusmonitor, so wie das Menü sie setzt (STANDARD, ALWAYS).</summary>
+    Private Sub statusMonitorResetObjekt(ByVal p_Message As Galnelio.Controls.StatusMonitor.Message)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, New Galnelio.Controls.StatusMonitor.Objekt(p_Message, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.ALWAYS))
     End Sub
 
     ''' <summary>
