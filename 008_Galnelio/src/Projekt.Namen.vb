@@ -102,6 +102,13 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Kombinationen (KombinationListe) unter dem Namen der Speicherpräsentation.</summary>
+    Public ReadOnly Property m_Kombinationen() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombinationListe
+        End Get
+    End Property
+
     Public Function getAuslegung() As Galnelio.Auslegung.Kombination.DataList
         Return m_kombination
     End Function
@@ -429,6 +436,11 @@ Partial Public Class Projekt
         m_LastprofilTyp_Gewaehlt = p_LastgangTyp
     End Sub
 
+    ''' <summary>Der Lastgang des Projekts (Lastprofil), wie die Speicherberechnung ihn liest.</summary>
+    Public Function getAktuellenLastgang() As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+        Return TryCast(Lastprofil, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+    End Function
+
     Public ReadOnly Property Lastgang_Typ() As String
         Get
             Return m_LastprofilTyp_Gewaehlt
@@ -560,6 +572,91 @@ Partial Public Class Projekt
     Public Property WR_Bevorzugen_Faktor_Ueberschreitung_Trafoa_zu_PV As Decimal
     Public Property Auslegungsokorrigierer2_auslegungsdiff_faktor As Decimal
     Public Property Auslegungsokorrigierer2_aufrunden_faktor As Decimal
+
+#End Region
+
+#Region "Kennwerte unter weiteren Namen"
+
+    ''' <summary>Die Zahl der Module aller Dächer (AnzahlModuleInDaecherliste).</summary>
+    Public ReadOnly Property AnzahlModule() As Integer
+        Get
+            Return AnzahlModuleInDaecherliste
+        End Get
+    End Property
+
+    ''' <summary>Die Anlagenleistung in kWp (Anlagenleistung_kWp), unter den Namen der Filter, Ausdrucke und Prüfungen.</summary>
+    Public ReadOnly Property Anlagengroesse_kWp() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property Anlagengroesse() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property Gesamtleistung() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property PV_Anlage_Leistung_kWp() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    ''' <summary>Der AC-Anschlussplan (ACAnschlussplan).</summary>
+    Public ReadOnly Property AnschlussplanAC() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            Return m_ACAnschlussplan
+        End Get
+    End Property
+
+    ''' <summary>Die Modultemperaturen der Auslegung: die niedrigste (für die Leerlaufspannung) und die höchste.</summary>
+    Public ReadOnly Property TemperaturMin() As Decimal
+        Get
+            Return MinTemperaturModulUoc_grad
+        End Get
+    End Property
+
+    Public ReadOnly Property TemperaturMax() As Decimal
+        Get
+            Return MaxTemperaturModul_grad
+        End Get
+    End Property
+
+    ''' <summary>Ob Schnee- und Windlast vorgegeben (von Hand eingegeben) sind, und die vorgegebenen Lasten in kN/m².</summary>
+    Public ReadOnly Property LastenVorgegeben() As Boolean
+        Get
+            Return LasteingabeManuell
+        End Get
+    End Property
+
+    Public ReadOnly Property Schneelast_kN_m2() As Decimal
+        Get
+            Return Schneelast
+        End Get
+    End Property
+
+    Public ReadOnly Property Windlast_kN_m2() As Decimal
+        Get
+            Return Windlast
+        End Get
+    End Property
+
+    ''' <summary>Der Hauptkunde des Projekts (HauptKunde), wie Equals ihn vergleicht.</summary>
+    Public ReadOnly Property Kunde() As Galnelio.Kontakt.Kundendaten
+        Get
+            Return HauptKunde
+        End Get
+    End Property
+
+    ''' <summary>Die Bezeichnung des Zielstandorts, wie die Standortwahl sie setzt (gehalten).</summary>
+    Public Property StandortBezeichnung As String
 
 #End Region
 
