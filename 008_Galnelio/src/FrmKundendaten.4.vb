@@ -56,12 +56,12 @@ Partial Public Class FrmKundendaten
         If Not kunde Is Nothing Then
             Dim iDuplicate As Integer
             For Each k As Galnelio.Kontakt.Kundendaten In kunde
-                If Me.findKontakt(k) Then
+                If Me.testeObKundendatenSchonVorhandenIst(k) Then
                     ' The first rename passes -1. If that name is also taken, the suffixes 1, 2,
-                    ' 3, … are tried until findKontakt no longer finds a match.
+                    ' 3, … are tried until testeObKundendatenSchonVorhandenIst no longer finds a match.
                     renameKundendatenWegenKopieren(k, -1)
                     iDuplicate = 1
-                    While findKontakt(k)
+                    While testeObKundendatenSchonVorhandenIst(k)
                         renameKundendatenWegenKopieren(k, iDuplicate)
                         iDuplicate += 1
                     End While
@@ -74,22 +74,22 @@ Partial Public Class FrmKundendaten
             Next
         End If
 
-        reqFill()
+        fillListViews()
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The action buttons stay hidden until the next change of selection in the overview shows
         ' them again.
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If Not m_kundendatenListe Is Nothing AndAlso Not lvKundendaten.SelectedItems Is Nothing AndAlso Not lvKundendaten.SelectedItems(0) Is Nothing Then
+        If Not m_kundendatenListe Is Nothing AndAlso Not lvListeOverview.SelectedItems Is Nothing AndAlso Not lvListeOverview.SelectedItems(0) Is Nothing Then
             For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
                 ' The selected row is matched to a contact by first name (column 1) and place
                 ' (column 2) only, with a case-sensitive comparison. If several contacts share
                 ' both values, the first one in the list is used.
-                If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+                If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                     m_aktuellZuEditierenderKontakt = kunde
-                    zeigeKundendaten(kunde)
+                    schreibeWerte(kunde)
                     userRegisterkarten.selectRegisterkarte("")
                     Exit Sub
                 End If
@@ -100,14 +100,14 @@ Partial Public Class FrmKundendaten
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buUebernehmeKundendaten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' A clone, not the list entry, is passed to the event.
-                Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
+                Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 RaiseEvent uebernehmeKundendaten(Me, uebernommeneKundendaten)
                 setStatus(m_toString(""))
                 Exit For
@@ -117,18 +117,18 @@ Partial Public Class FrmKundendaten
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim iDuplicate As Integer = 0
-        setButtonsVisible(False)
+        enableOverviewButtons(False)
 
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
-                Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Clone(), Galnelio.Kontakt.Kundendaten)
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+                Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 ' Same renaming scheme as the import, so the copy never collides with an existing
                 ' contact.
                 renameKundendatenWegenKopieren(kopieDerKundendaten, -1)
                 iDuplicate = 1
-                While (findKontakt(kopieDerKundendaten) = True)
+                While (testeObKundendatenSchonVorhandenIst(kopieDerKundendaten) = True)
                     renameKundendatenWegenKopieren(kopieDerKundendaten, iDuplicate)
                     iDuplicate += 1
                 End While
@@ -137,7 +137,7 @@ Partial Public Class FrmKundendaten
                     RaiseEvent schreibeKundendatenListeInBenutzerDatenbank(Me, m_kundendatenListe)
                     setStatus(m_toString(Galnelio.Sprache.SCR.Erstellt))
                 End If
-                reqFill()
+                fillListViews()
                 ' The list was changed inside the For Each, so the loop must end here. Continuing
                 ' would make the enumerator throw.
                 Exit For
@@ -146,23 +146,23 @@ Partial Public Class FrmKundendaten
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Private Sub buLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        setButtonsVisible(False)
-        If m_kundendatenListe Is Nothing OrElse lvKundendaten.SelectedItems Is Nothing OrElse lvKundendaten.SelectedItems(0) Is Nothing Then Exit Sub
+        enableOverviewButtons(False)
+        If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvKundendaten.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvKundendaten.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' If the contact being deleted is open in the editor, the editor is cleared first
                 ' so it no longer refers to a removed contact.
                 If kunde.Equals(m_aktuellZuEditierenderKontakt) Then
                     m_aktuellZuEditierenderKontakt = Nothing
-                    zeigeKundendaten(Nothing)
+                    schreibeWerte(Nothing)
                 End If
                 m_kundendatenListe.Remove(kunde)
                 If Not m_kundendatenListe Is Nothing Then
                     RaiseEvent schreibeKundendatenListeInBenutzerDatenbank(Me, m_kundendatenListe)
                     setStatus(m_toString(""))
                 End If
-                reqFill()
+                fillListViews()
                 ' Leaving right after Remove is required, because continuing the For Each over the
                 ' changed list would throw.
                 Exit Sub
@@ -184,17 +184,17 @@ Partial Public Class FrmKundendaten
 
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Protected Sub lvListeCopy_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If lvKundendatenKopieren Is Nothing Then Exit Sub
+        If lvListeCopy Is Nothing Then Exit Sub
     End Sub
 
     <System.Reflection.ObfuscationAttribute(Exclude:=True)> Protected Sub lvListeOverview_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If pOverview Is Nothing OrElse buEdit Is Nothing OrElse buLoeschen Is Nothing Then Exit Sub
 
         ' Edit, copy and delete work on the selected row, so their buttons follow the selection.
-        If lvKundendaten.SelectedItems.Count > 0 Then
-            setButtonsVisible(True)
+        If lvListeOverview.SelectedItems.Count > 0 Then
+            enableOverviewButtons(True)
         Else
-            setButtonsVisible(False)
+            enableOverviewButtons(False)
         End If
     End Sub
 #End Region
