@@ -114,7 +114,7 @@ Namespace welvinex.Modulfeld
 
 			Dim moduleGegenueber As New List(Of PVModul)
 			Dim moduleGleicherKante As New List(Of PVModul)
-			Me.Aufdachelemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, moduleGleicherKante, moduleGegenueber)
+			Me.RoofElemente.setListenMitModulenGleicherKanteVonRefModulAbhaengigRichtung(p_Modul, p_Richtung, moduleGleicherKante, moduleGegenueber)
 
 			Dim verlaengertePvms As New List(Of PVModul)
 			For Each pvmKante As PVModul In moduleGleicherKante
@@ -130,7 +130,7 @@ Namespace welvinex.Modulfeld
 			' setzeGestellsystem, this method does not check the count.
 			GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengertePvms, _
 																														p_Richtung, GrundSchienen, EinlegeSchienen, _
-																														Me.Aufdachelemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, _
+																														Me.RoofElemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, _
 																														Dachkonstruktionen(0), Me.BB, Modullaenge, Modulbreite, _
 																														Me.PvModule, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms)
 
@@ -183,8 +183,8 @@ Namespace welvinex.Modulfeld
 
 			GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(Me.PvModule, _
 																																						 Me.GrundSchienen, Me.EinlegeSchienen, _
-																																						 Me.Aufdachelemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, Dachkonstruktionen(0), _
-																																						 Me.BB, Modullaenge, Modulbreite, Me.PvModule, Me.Aufdachelemente)
+																																						 Me.RoofElemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, Dachkonstruktionen(0), _
+																																						 Me.BB, Modullaenge, Modulbreite, Me.PvModule, Me.RoofElemente)
 		End Sub
 
 		''' <summary>
