@@ -103,7 +103,7 @@ Namespace Galnelio.PVscout
                 ' A False result means the page is not finished. The flag stays set and True is
                 ' returned, so the engine calls print again and the same page continues on the
                 ' next sheet.
-                If Not ZusammenfassungDruckeSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite1(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -127,7 +127,7 @@ Namespace Galnelio.PVscout
                     DirectCast(m_PrintEngine, PrintEngine).setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(0), SeitenAnzahl_ZusamenfassungSeite2)
                 End If
 
-                If Not ZusammenfassungDruckeSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite2(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -143,7 +143,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite3(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -155,7 +155,7 @@ Namespace Galnelio.PVscout
                 '---------------------
                 '-- Zusammenfassung -
                 '---------------------
-                If Not ZusammenfassungDruckeSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
+                If Not druckeDeckblattSeite4(DirectCast(m_PrintEngine, PrintEngine).doPrintFrame(True, PrintEngine.Sprache, getLabel(tSeiten, PrintEngine.Sprache), False, False, Nothing)) Then
                     Return True
                 End If
 
@@ -436,6 +436,16 @@ Namespace Galnelio.PVscout
 
         Private Function doNewLine(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
             Return VerschiebeBereich(p_printingArea, p_dx, p_dy)
+        End Function
+
+        ''' <summary>
+        ''' Ein Wert als Text mit seiner Einheit: p_wert im Format p_format (leer: das allgemeine
+        ''' Format der aktuellen Kultur), dahinter, wenn gegeben, ein Leerzeichen und p_einheit.
+        ''' </summary>
+        Private Function FormatiereWert(ByVal p_wert As Decimal, ByVal p_format As String, ByVal p_einheit As String) As String
+            Dim text As String = p_wert.ToString(p_format)
+            If String.IsNullOrEmpty(p_einheit) Then Return text
+            Return text & " " & p_einheit
         End Function
 
         Private Function OffsetArea(ByVal p_printingArea As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF

@@ -151,6 +151,42 @@ Public Class IXRATEC
     End Property
 
     ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReLay (einlagig) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRelay() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReLayEinlagig
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReDuce (einlagig, Trapez) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstReduce() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReJect BA (Aufständerung Süd) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRejectBA() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReJectBaSuedAufstaenderung
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Ob das erzeugte Gestellsystem ein ReLight (Aufständerung Ost-West) ist (wie Zenlalio.istAufstaenderungBox).
+    ''' </summary>
+    Public ReadOnly Property IstRelight() As Boolean
+        Get
+            Return TypeOf Me.IGestellSys Is PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Liefert das verwendete Befestigungsmittel
     ''' </summary>
     ''' <value></value>
@@ -383,6 +419,19 @@ Public Class IXRATEC
         ' variant in place.
         Me.m_IGestellsystem = lIgestellsystem
 
+    End Sub
+
+    ''' <summary>Nummer des Gestellsystemtyps in der Auswahlliste der Oberfläche (ab 1).</summary>
+    Public Property Typnummer As Integer
+
+    ''' <summary>
+    ''' Legt das Gestell mit den Werten der Oberfläche an (UserGestellsystemIXRATEC.erstelleGestellsystemVonGUI):
+    ''' Trapezblech gilt für die Reduce-Typen, die Schraube zählt, sobald eine gewählt ist, das Druck-Setup (eloxierte
+    ''' Klemmen) gibt eloxiert, Anstell- und Sonneneinfallswinkel und die Materialart kommen von diesem Objekt und der Dachzeichnung.
+    ''' </summary>
+    Public Sub setzeDaten(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Windgeschwindigkeit As Decimal, ByVal p_Neigung_Grad As Decimal, ByVal p_Gebaeudehoehe As Double, ByVal p_Befestigungsmittel As Global.IXRATEC.Artikel.Haken, ByVal p_holzSchraube As Global.IXRATEC.Artikel.Schraube, ByVal p_MontageartZuSessionline As Boolean, ByVal p_ModultraegerSchiene As Global.IXRATEC.Typ.Schienentyp, ByVal p_DruckSetupZB As Boolean, ByVal p_Randabstand As Integer, ByVal p_Pressoffset As Integer, ByVal p_Winkelmaster As Double, ByVal p_Gelaendekategorie As Object)
+        Dim trapezAktiv As Boolean = p_Art = Global.IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_CLASSIC_EINLAGIG_TRAPEZ OrElse p_Art = Global.IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
+        Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, Me.Dachkonstruktion, trapezAktiv, p_Befestigungsmittel, p_holzSchraube, p_holzSchraube IsNot Nothing, p_ModultraegerSchiene, p_DruckSetupZB, Me.SonnenEinfallwinkel_grad, Me.Anstellwinkel_grad, 0, PVscout.Dachzeichnung.DatenDachzeichnung.AktuelleDaten.Materialart)
     End Sub
 
     ''' <summary>
