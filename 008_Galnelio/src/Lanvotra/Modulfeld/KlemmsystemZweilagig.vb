@@ -31,6 +31,11 @@ Namespace Lanvotra.Modulfeld
 
 
 #Region "Konstruktor"
+        ''' <summary>Ein leeres Modulfeld, wie es der Getter IModulfeld des Gestellsystems anlegt.</summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' stellt ein Feld von PV-Modulen dar.
         ''' </summary>

@@ -151,6 +151,11 @@ Partial Public Class KlemmenZweilagig
     End Property
 #End Region
 
+    ''' <summary>Ein leeres Modulfeld, wie es der Getter IModulfeld des Gestellsystems anlegt.</summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' The constructor is private, so instances can only be created from within this class.
     ''' </summary>
