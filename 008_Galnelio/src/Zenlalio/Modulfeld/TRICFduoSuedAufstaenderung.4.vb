@@ -47,7 +47,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' example, positions 0, 1000 and 2000 give columns 1, 2 and 3, even if no single row holds
         ' all three.
         b = (From m In PvModule
-             Group By spaltenPos = m.PositionInMM.X Into Group
+             Group By spaltenPos = m.Left_cm * 10 Into Group
              Order By spaltenPos
              Select spaltenPos).ToList()
         For spaltenNr = 1 To b.Count
@@ -60,7 +60,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' Numbers the distinct topInMM values from 1, top to bottom. A module joins a row only on
         ' an exactly equal topInMM.
         c = (From m In PvModule
-             Group By reihenPos = m.PositionInMM.Y Into Group
+             Group By reihenPos = m.Top_cm * 10 Into Group
              Order By reihenPos
              Select reihenPos).ToList()
         For reihenNr = 1 To c.Count
@@ -74,8 +74,8 @@ Partial Public Class TRICFduoSuedAufstaenderung
         ' Groups modules into rows by topInMM. The sort before grouping keeps each row ordered by
         ' leftInMM, so j = 0 is the leftmost module of its row.
         reihe = (From m In PvModule
-                 Order By m.PositionInMM.X
-                 Group By reihenPos = m.PositionInMM.Y Into Group
+                 Order By m.Left_cm * 10
+                 Group By reihenPos = m.Top_cm * 10 Into Group
                  Order By reihenPos).ToDictionary(Function(grp) grp.reihenPos, Function(grp) grp.Group.ToList())
 
         For i = 0 To reihe.Count - 1
@@ -94,11 +94,11 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         daten.IndexSpalte = j + 1
                         ' This is the column within the whole field; IndexSpalte only counts
                         ' positions within this row.
-                        daten.IndexSpalteModulfeld = spaltenDic(pvmTRICF.PositionInMM.X)
-                        daten.IndexReiheModulfeld = reihenDic(pvmTRICF.PositionInMM.Y)
-                        daten.ModulfeldLinkeKante_cm = reihenliste.Select(Function(m) m.PositionInMM.X).Min()
+                        daten.IndexSpalteModulfeld = spaltenDic(pvmTRICF.Left_cm * 10)
+                        daten.IndexReiheModulfeld = reihenDic(pvmTRICF.Top_cm * 10)
+                        daten.ModulfeldLinkeKante_cm = reihenliste.Select(Function(m) m.Left_cm * 10).Min()
                         daten.ModulfeldRechteKante_cm = reihenliste.Select(Function(m) m.Right_cm * 10).Max()
-                        daten.ModulfeldObereKante_cm = pvmTRICF.PositionInMM.Y
+                        daten.ModulfeldObereKante_cm = pvmTRICF.Top_cm * 10
                         daten.ModulfeldUntereKante_cm = pvmTRICF.bottomInMM
                         ' For example, a Width of 1700 gives 170.
                         daten.Modulbreite_cm = CSng(pvmTRICF.sizeInMM.Width / 10)
@@ -128,8 +128,8 @@ Partial Public Class TRICFduoSuedAufstaenderung
 
                                 If pvmTRICF.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
                                     If pvmTRICF.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
-                                        oben = pvmTRICF.PositionInMM.Y
-                                        links = pvmTRICF.PositionInMM.X
+                                        oben = pvmTRICF.Top_cm * 10
+                                        links = pvmTRICF.Left_cm * 10
                                         rechts = pvmTRICF.Right_cm * 10
                                         ' Walks the row from its second module, not from this one.
                                         ' It widens rechts over each PVModulTRICF whose bottom gap
@@ -153,8 +153,8 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                     End If
 
                                     If pvmTRICF.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
-                                        oben2 = pvmTRICF.PositionInMM.Y
-                                        links2 = pvmTRICF.PositionInMM.X
+                                        oben2 = pvmTRICF.Top_cm * 10
+                                        links2 = pvmTRICF.Left_cm * 10
                                         rechts2 = pvmTRICF.Right_cm * 10
                                         reihenlisteLinks = reihe.Values.ElementAtOrDefault(i)
                                         ' Same walk towards the left, starting at the
@@ -163,7 +163,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                             pvmNachLinks = TryCast(reihenlisteLinks(indexLinks), PVModulTRICF)
                                             If pvmNachLinks IsNot Nothing Then
                                                 If pvmNachLinks.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
-                                                    links2 = pvmNachLinks.PositionInMM.X
+                                                    links2 = pvmNachLinks.Left_cm * 10
                                                 Else
                                                     Exit For
                                                 End If

@@ -23,7 +23,7 @@ Namespace welvinex.Modulfeld
             Dim d As New Dictionary(Of Rail, Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
 
 
-            For Each io In RoofElemente.getItemsOfType(Of Rail)
+            For Each io As Rail In RoofElemente.getItemsOfType(Of Rail)
                 Dim s As Rail = io
                 ' Rails shorter than the field width are never assigned.
                 If s.Laenge_m >= getBreiteFeld_m() Then

@@ -83,7 +83,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
                     Else
                         punkt = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 + i * abstandCm), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                     End If
-                    Dim befestigung As New RafterPoint(punkt, Dach.Massstab, Dach, -1, 10)
+                    Dim befestigung As New RafterPoint(punkt, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     befestigung.Visible = True
                     BefestigungsPunkte.Add(befestigung)
                 Next
@@ -100,7 +100,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
                     Else
                         punkt = New PointF(CSng(schiene.positionInCM.X + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                     End If
-                    Dim befestigung As New RafterPoint(punkt, Dach.Massstab, Dach, -1, 10)
+                    Dim befestigung As New RafterPoint(punkt, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     befestigung.Visible = True
                     BefestigungsPunkte.Add(befestigung)
                 Next
@@ -120,9 +120,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
             ' Horizontal rails only use constructions that reach at least one rail; vertical rails
             ' take every construction on the roof.
             If SchienenVertikal = False Then
-                result = Dach.GesamteDachkonstruktionAufDach.FindAll(Function(dk) GrundSchienen.Contains([gs]) AndAlso [dk].ErreichbareSchienen.Count > 0)
+                result = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) GrundSchienen.Contains([gs]) AndAlso [dk].ErreichbareSchienen.Count > 0)
             Else
-                result = Dach.GesamteDachkonstruktionAufDach.FindAll(Function(dk) GrundSchienen.Contains([gs]))
+                result = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) GrundSchienen.Contains([gs]))
             End If
 
             For Each dk In result
@@ -132,7 +132,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Else
                     stempelKoordinaten = New PointF(CSng(gs.positionInCM.X + gs.RailSize.Width * 0.5), CSng(CDbl(dk.top_cm(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 End If
-                Dim befestigungspunkt As New RafterPoint(stempelKoordinaten, Dach.Massstab, Dach, -1, 10)
+                Dim befestigungspunkt As New RafterPoint(stempelKoordinaten, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                 befestigungspunkt.Visible = True
                 BefestigungsPunkte.Add(befestigungspunkt)
             Next
@@ -164,7 +164,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
         maxKragArmX = Montagesystem.MaxKragarmX / 1000
         maxKragArmY = Montagesystem.MaxKragarmY / 1000
         Pvliste = PvModule
-        RoofElemente.UeberschrittenenKragarmPruefen(maxKragArmX, maxKragArmY, Pvliste, schienen, BefestigungsPunkte, Dach, innen)
+        RoofElemente.UeberschrittenenKragarmPruefen(maxKragArmX, maxKragArmY, Pvliste, schienen, BefestigungsPunkte, Me.RoofElemente, innen)
         PvModule = Pvliste
     End Sub
 
