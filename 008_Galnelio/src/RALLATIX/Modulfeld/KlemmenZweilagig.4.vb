@@ -44,14 +44,14 @@ Partial Public Class KlemmenZweilagig
             If Me.isUeberhaengendesMontagesystem Then
                 ' Edge values are divided by 10 to match rail coordinates, and the difference by
                 ' 100 to compare with the minimum edge distance.
-                Dim abstandOben As Double = Math.Abs(DachFlaeche.Rand_Oben / 10 - leiste.Oben) / 100
+                Dim abstandOben As Double = Math.Abs(DachFlaeche.Rand_Oben / 10 - leiste.Top_cm) / 100
                 Dim abstandUnten As Double = Math.Abs(DachFlaeche.Rand_Unten / 10 - leiste.Bottom_cm) / 100
                 If abstandOben <= Randabstand_Senkrecht_min OrElse abstandUnten <= Randabstand_Senkrecht_min Then
                     ' Ten percent more points, rounded up, so 5 becomes 6 and 2 becomes 3.
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
                 End If
             ElseIf DatenZeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH Then
-                Dim abstandLinks As Double = Math.Abs(DachFlaeche.Rand_Links / 10 - leiste.Links) / 100
+                Dim abstandLinks As Double = Math.Abs(DachFlaeche.Rand_Links / 10 - leiste.Left_cm) / 100
                 Dim abstandRechts As Double = Math.Abs(DachFlaeche.Rand_Rechts / 10 - leiste.Right_cm) / 100
                 If abstandLinks <= Randabstand_Waagrecht_min OrElse abstandRechts <= Randabstand_Waagrecht_min Then
                     anzahlPunkte = CInt(Math.Ceiling(anzahlPunkte * 1.1))
@@ -85,7 +85,7 @@ Partial Public Class KlemmenZweilagig
                         punktLage = New PointF(leiste.positionInCM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
-                    Dim Befestigungspunkt As New RafterPoint(punktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
+                    Dim Befestigungspunkt As New RafterPoint(punktLage, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     Befestigungspunkt.Visible = True
                     BefestigungsPunkte.Add(Befestigungspunkt)
                 Next
@@ -103,7 +103,7 @@ Partial Public Class KlemmenZweilagig
                         randPunktLage = New PointF(leiste.positionInCM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                     End If
 
-                    Dim randBefestigungspunkt As New RafterPoint(randPunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
+                    Dim randBefestigungspunkt As New RafterPoint(randPunktLage, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     randBefestigungspunkt.Visible = True
                     BefestigungsPunkte.Add(randBefestigungspunkt)
                 Next
@@ -125,11 +125,11 @@ Partial Public Class KlemmenZweilagig
             If Not Me.isUeberhaengendesMontagesystem Then
                 ' And binds tighter than OrElse, so this means (start vector and from top left) or
                 ' (end vector and not from top left).
-                Modultraeger = DirectCast(DachFlaeche, RoofElemente).GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.Vektor.isEqualTo(neueGrundschiene.Vektor) And dk.Vektor_von_Oben_Links OrElse _
+                Modultraeger = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.Vektor.isEqualTo(neueGrundschiene.Vektor) And dk.Vektor_von_Oben_Links OrElse _
                                          dk.Vektor.isEqualTo(neueGrundschiene.Vektor_End) AndAlso Not dk.Vektor_von_Oben_Links)
             Else
                 ' Takes members whose midpoint X lies within the rail's X range.
-                Modultraeger = DirectCast(DachFlaeche, RoofElemente).GesamteDachkonstruktionAufDach.FindAll _
+                Modultraeger = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll _
                 (Function(dk) dk.Location.X + dk.Laenge * 0.5 >= neueGrundschiene.Location.X AndAlso dk.Location.X + dk.Laenge * 0.5 <= neueGrundschiene.Location_End_UTM.X AndAlso Math.Abs(dk.Location.Y - neueGrundschiene.Location.Y) < neueGrundschiene.Laenge)
             End If
 
@@ -141,7 +141,7 @@ Partial Public Class KlemmenZweilagig
                     neuerBefestigungspunktLage = New PointF(g.positionInCM.X + g.Size_UTM.Width * 0.5, m.getPosition_Y(True) + DatenZeichnung.RafterPoint_Hoehe * 0.5)
                 End If
 
-                neueBefestigungspunkt = New RafterPoint(neuerBefestigungspunktLage, DachFlaeche.Massstab, DachFlaeche, -1, 10)
+                neueBefestigungspunkt = New RafterPoint(neuerBefestigungspunktLage, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                 neueBefestigungspunkt.Visible = True
                 BefestigungsPunkte.Add(neueBefestigungspunkt)
             Next
@@ -166,7 +166,7 @@ Partial Public Class KlemmenZweilagig
 
         ' Both limits are scaled by 1000 before the check.
         RoofElemente.UeberschrittenenKragarmPruefen(CM_l_Kragarm_max(Modul) * 1000, CM_L_Gestell(Modul) * 1000, _
-                                                    PvModule, alleTraeger, BefestigungsPunkte, DirectCast(DachFlaeche, RoofElemente), alleModule)
+                                                    PvModule, alleTraeger, BefestigungsPunkte, Me.RoofElemente, alleModule)
     End Sub
 #End Region
 
