@@ -17,9 +17,9 @@ Partial Public Class EinlegesystemZweilagig
 
             ' Only roof members whose segment flag matches the field's flag get fastening points.
             If Not getSegment Then
-                BefestigungsMittel = CType(mDach, RoofElemente).GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = False)
+                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = False)
             Else
-                BefestigungsMittel = CType(mDach, RoofElemente).GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = True)
+                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = True)
             End If
 
             For Each konstruktion In BefestigungsMittel
@@ -63,7 +63,7 @@ Partial Public Class EinlegesystemZweilagig
         PVModulListe = PvModule
         ' Both limits are divided by 1000 before the check, so a value of 500 is passed as 0.5.
         ' The module list goes through a local and is then assigned back to PvModule.
-        RoofElemente.UeberschrittenenKragarmPruefen(mUnterbau.Kraegerauskragung / 1000, mUnterbau.getTraegerUeberstand / 1000, PVModulListe, liste, BefestigungsPunkte, CType(mDach, RoofElemente), ausgabeDetails)
+        RoofElemente.UeberschrittenenKragarmPruefen(mUnterbau.Kraegerauskragung / 1000, mUnterbau.getTraegerUeberstand / 1000, PVModulListe, liste, BefestigungsPunkte, Me.RoofElemente, ausgabeDetails)
         PvModule = PVModulListe
     End Sub
 
