@@ -11,8 +11,8 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         Dim markeBereiche As New List(Of KeyValuePair(Of Integer, Tuple(Of Boolean, Boolean, Boolean, Boolean))) ' Speicherfeld für: Einheit und BereichTuple in Reihe
 
         ' Generatoreinheiten nach Reihen gruppieren
-        Dim reihenEinheiten As Dictionary(Of Single, List(Of IGeneratorEinheit)) = PVGeneratorEinheiten.OrderBy(Function(einheit) einheit.Position.Y) _
-            .GroupBy(Function(einheit) einheit.Position.Y, Function(schluessel, einheiten) New With {.PositionY = schluessel, .Einheiten = einheiten}) _
+        Dim reihenEinheiten As Dictionary(Of Single, List(Of IGeneratorEinheit)) = PVGeneratorEinheiten.OrderBy(Function(einheit) einheit.Top_cm) _
+            .GroupBy(Function(einheit) einheit.Top_cm, Function(schluessel, einheiten) New With {.PositionY = schluessel, .Einheiten = einheiten}) _
             .OrderBy(Function(gruppe) gruppe.PositionY) _
             .ToDictionary(Function(gruppe) gruppe.PositionY, Function(gruppe) gruppe.Einheiten.ToList())
 

@@ -24,8 +24,8 @@ Namespace Zenlalio.Modulfeld
             ' width unchanged. Rows are grouped by exactly equal Single Y, so units whose Y
             ' differs by any amount land in separate rows.
             Dim PVGeneratorEinheitenMtx As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) = (From ge In PVGeneratorEinheiten
-                                                                                                                                     Where Not (ge.Top_cm > p_ObereBegrenzung_cm) AndAlso ge.Top_cm + (ge.Höhe / 10) >= p_UntereBegrenzung_cm
-                                                                                                                                     Where Not (ge.Left_cm > p_RechteBegrenzung_cm) AndAlso ge.Left_cm + ge.Breite >= p_LinkeBegrenzung_cm
+                                                                                                                                     Where Not (ge.Top_cm > p_ObereBegrenzung_cm) AndAlso ge.Top_cm + (ge.Height_cm) >= p_UntereBegrenzung_cm
+                                                                                                                                     Where Not (ge.Left_cm > p_RechteBegrenzung_cm) AndAlso ge.Left_cm + ge.Width_cm >= p_LinkeBegrenzung_cm
                                                                                                                                      Order By ge.Top_cm
                                                                                                                                      Group By Key = ge.Top_cm Into Fg = Group
                                                                                                                                      Order By Key

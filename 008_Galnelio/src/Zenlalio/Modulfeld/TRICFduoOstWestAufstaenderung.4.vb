@@ -13,7 +13,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 		' Units are grouped by equal left edge, groups sorted by that edge, and units within a
 		' group ordered by bottom edge. So i is the group index and j the position inside the
 		' group.
-		Dim DreireihigeEinheitenGruppen As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) = Me.PVGeneratorEinheiten.OrderBy(Function(x) x.Position.Bottom).GroupBy(Function(y) y.Position.Left, Function(y, group) New With {.Key = y, .Value = group}).OrderBy(Function(z) z.Key).ToDictionary(Function(u) u.Key, Function(v) v.Value.ToList)
+		Dim DreireihigeEinheitenGruppen As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) = Me.PVGeneratorEinheiten.OrderBy(Function(x) x.Bottom_cm).GroupBy(Function(y) y.Left_cm, Function(y, group) New With {.Key = y, .Value = group}).OrderBy(Function(z) z.Key).ToDictionary(Function(u) u.Key, Function(v) v.Value.ToList)
 
 		For i As Integer = 0 To DreireihigeEinheitenGruppen.Count - 1 Step 1
 

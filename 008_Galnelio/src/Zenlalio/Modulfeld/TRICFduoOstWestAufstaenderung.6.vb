@@ -13,12 +13,12 @@ Partial Public Class TRICFduoOstWestAufstaenderung
     ''' sides on or off.
     ''' </summary>
     Private Sub GesondertenBereichSetzen(ByVal p_IDGesonderteBehandlung As Integer, ByVal p_Links As Boolean, ByVal p_Rechts As Boolean, ByVal p_Oben As Boolean, ByVal p_Unten As Boolean)
-        ' Units form a row only if their Bounds.Y values are exactly equal. Sorting by X before
+        ' Units form a row only if their Top_cm values are exactly equal. Sorting by Left_cm before
         ' grouping keeps each row's units left to right, and rows are added in ascending Y.
         Dim _Zeilen = (From _Generator In PVGeneratorEinheiten
                        Where _Generator.DBIDGesonderteBehandlung = p_IDGesonderteBehandlung
-                       Order By _Generator.Bounds.X
-                       Group By _ZeileY = _Generator.Bounds.Y Into Group
+                       Order By _Generator.Left_cm
+                       Group By _ZeileY = _Generator.Top_cm Into Group
                        Order By _ZeileY).ToDictionary(Function(_Item) _Item._ZeileY, Function(_Item) _Item.Group.ToList())
 
         For _iteratorZeile As Integer = 0 To _Zeilen.Count - 1
