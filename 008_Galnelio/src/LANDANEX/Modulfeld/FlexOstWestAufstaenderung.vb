@@ -245,8 +245,8 @@ Namespace LANDANEX.Modulfeld
                 CType(CType(CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).Haken.Breite_m, Single) / 1000.0F, Single),
                 Me.RoofElemente, Me.DatenZeichnung.mmToPixelY * 10,
                 CType(CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).beamLength_mm, Double) / 1000,
-                Me.YPosModulfeldOben_m - CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,
-                Me.YPosModulfeldUnten_m + CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,
+                Me.Oben_m - CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,
+                Me.Unten_m + CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,
                 Me.ModulfeldHoehe
                 )
         End Sub
