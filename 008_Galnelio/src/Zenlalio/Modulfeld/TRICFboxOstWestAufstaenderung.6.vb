@@ -72,41 +72,41 @@ Namespace Zenlalio.Modulfeld
             If p_Einheit.StatusAbstandLinks = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
                 ' For a left or right side, the neighbours above and below are asked about that
                 ' same side.
-                If p_Einheit.HatNachbarOben AndAlso _
-                   p_Einheit.NachbarOben.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatOberenNachbar AndAlso _
+                   p_Einheit.ObererNachbar.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
-                If p_Einheit.HatNachbarUnten AndAlso _
-                   p_Einheit.NachbarUnten.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatUnterenNachbar AndAlso _
+                   p_Einheit.UntererNachbar.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
             ElseIf p_Einheit.StatusAbstandRechts = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
-                If p_Einheit.HatNachbarOben AndAlso _
-                   p_Einheit.NachbarOben.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatOberenNachbar AndAlso _
+                   p_Einheit.ObererNachbar.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
-                If p_Einheit.HatNachbarUnten AndAlso _
-                   p_Einheit.NachbarUnten.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatUnterenNachbar AndAlso _
+                   p_Einheit.UntererNachbar.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
             ElseIf p_Einheit.StatusAbstandOben = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
                 ' For a top or bottom side, the neighbours to the left and right are asked
                 ' instead.
-                If p_Einheit.HatNachbarLinks AndAlso _
-                   p_Einheit.NachbarLinks.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatLinkenNachbar AndAlso _
+                   p_Einheit.LinkerNachbar.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
-                If p_Einheit.HatNachbarRechts AndAlso _
-                   p_Einheit.NachbarRechts.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatRechtenNachbar AndAlso _
+                   p_Einheit.RechterNachbar.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
             ElseIf p_Einheit.StatusAbstandUnten = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
-                If p_Einheit.HatNachbarLinks AndAlso _
-                   p_Einheit.NachbarLinks.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatLinkenNachbar AndAlso _
+                   p_Einheit.LinkerNachbar.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
-                If p_Einheit.HatNachbarRechts AndAlso _
-                   p_Einheit.NachbarRechts.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
+                If p_Einheit.hatRechtenNachbar AndAlso _
+                   p_Einheit.RechterNachbar.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then
                     Return True
                 End If
             End If

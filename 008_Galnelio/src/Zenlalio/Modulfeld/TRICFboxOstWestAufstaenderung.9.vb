@@ -43,11 +43,11 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         Next
 
         'Links
-        If p_AusgangsEinheit.HatNachbarLinks Then
+        If p_AusgangsEinheit.hatLinkenNachbar Then
             _ListeLinks = New List(Of GeneratorEinheitControl)
             ' The list only ever holds one neighbour. CType throws if the neighbour is not a
             ' GeneratorEinheitControl.
-            _ListeLinks.Add(CType(p_AusgangsEinheit.NachbarLinks, GeneratorEinheitControl))
+            _ListeLinks.Add(CType(p_AusgangsEinheit.LinkerNachbar, GeneratorEinheitControl))
 
             For Each _NachbarLinks In _ListeLinks
                 ' If no branch below matches, the side keeps Unbekannt when merged into the stored
@@ -89,9 +89,9 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Rechts
-        If p_AusgangsEinheit.HatNachbarRechts Then
+        If p_AusgangsEinheit.hatRechtenNachbar Then
             _ListeRechts = New List(Of GeneratorEinheitControl)
-            _ListeRechts.Add(CType(p_AusgangsEinheit.NachbarRechts, GeneratorEinheitControl))
+            _ListeRechts.Add(CType(p_AusgangsEinheit.RechterNachbar, GeneratorEinheitControl))
 
             For Each _NachbarRechts In _ListeRechts
                 _StatusRechts = EnumStatusAbstaende.Unbekannt
@@ -123,15 +123,15 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Oben
-        If p_AusgangsEinheit.HatNachbarOben Then
+        If p_AusgangsEinheit.hatOberenNachbar Then
             _ListeOben = New List(Of GeneratorEinheitControl)
-            _ListeOben.Add(CType(p_AusgangsEinheit.NachbarOben, GeneratorEinheitControl))
+            _ListeOben.Add(CType(p_AusgangsEinheit.ObererNachbar, GeneratorEinheitControl))
 
             For Each _NachbarOben In _ListeOben
                 _StatusOben = EnumStatusAbstaende.Unbekannt
                 ' The gap is positive when the neighbour's bottom edge has a smaller value than
                 ' this unit's top edge.
-                _AbstandOben = Math.Round(p_AusgangsEinheit.Oben_cm - _NachbarOben.Unten_cm)
+                _AbstandOben = Math.Round(p_AusgangsEinheit.Oben_cm - _NachbarOben.Bottom_cm)
 
                 ' Vertical checks use a 5 cm tolerance instead of 1 cm. For example, a normal gap
                 ' of 30 and a height of 150 give the one-unit gap 210 ±5 cm.
@@ -159,15 +159,15 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Unten
-        If p_AusgangsEinheit.HatNachbarUnten Then
+        If p_AusgangsEinheit.hatUnterenNachbar Then
             _ListeUnten = New List(Of GeneratorEinheitControl)
-            _ListeUnten.Add(CType(p_AusgangsEinheit.NachbarUnten, GeneratorEinheitControl))
+            _ListeUnten.Add(CType(p_AusgangsEinheit.UntererNachbar, GeneratorEinheitControl))
 
             For Each _NachbarUnten In _ListeUnten
                 _StatusUnten = EnumStatusAbstaende.Unbekannt
                 ' This mirrors the top side: the neighbour's top edge minus this unit's bottom
                 ' edge.
-                _AbstandUnten = Math.Round(_NachbarUnten.Oben_cm - p_AusgangsEinheit.Unten_cm)
+                _AbstandUnten = Math.Round(_NachbarUnten.Oben_cm - p_AusgangsEinheit.Bottom_cm)
 
                 If Math.Abs(_AbstandUnten - p_AbstandVertikal_cm) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.Normal

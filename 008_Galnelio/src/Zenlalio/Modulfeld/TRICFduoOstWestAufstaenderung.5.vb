@@ -29,13 +29,13 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             For Each Modul In p_Einheit.PV_Module
                 BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
-            If p_Einheit.NachbarOstVorhanden Then
-                For Each Modul In CType(p_Einheit.NachbarOst, BasisEinheit).PV_Module
+            If p_Einheit.hatRechtenNachbar Then
+                For Each Modul In CType(p_Einheit.RechterNachbar, BasisEinheit).PV_Module
                     BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
-            If p_Einheit.NachbarWestVorhanden Then
-                For Each Modul In CType(p_Einheit.NachbarWest, BasisEinheit).PV_Module
+            If p_Einheit.hatLinkenNachbar Then
+                For Each Modul In CType(p_Einheit.LinkerNachbar, BasisEinheit).PV_Module
                     BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
@@ -45,13 +45,13 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             For Each Modul In p_Einheit.PV_Module
                 BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
-            If p_Einheit.NachbarOstVorhanden Then
-                For Each Modul In CType(p_Einheit.NachbarOst, BasisEinheit).PV_Module
+            If p_Einheit.hatRechtenNachbar Then
+                For Each Modul In CType(p_Einheit.RechterNachbar, BasisEinheit).PV_Module
                     BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
-            If p_Einheit.NachbarWestVorhanden Then
-                For Each Modul In CType(p_Einheit.NachbarWest, BasisEinheit).PV_Module
+            If p_Einheit.hatLinkenNachbar Then
+                For Each Modul In CType(p_Einheit.LinkerNachbar, BasisEinheit).PV_Module
                     BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If

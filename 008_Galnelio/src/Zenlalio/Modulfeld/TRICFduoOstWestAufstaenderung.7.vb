@@ -41,11 +41,11 @@ Namespace Zenlalio.Modulfeld
             Next
 
             '# Links prüfen
-            If p_AusgangsEinheit.HatNachbarLinks Then
+            If p_AusgangsEinheit.hatLinkenNachbar Then
                 listeLinks = New List(Of GeneratorEinheitControl)
                 ' DirectCast throws InvalidCastException if the neighbour is not a
                 ' GeneratorEinheitControl. The list holds one entry, so the loop runs once.
-                listeLinks.Add(DirectCast(p_AusgangsEinheit.NachbarLinks, GeneratorEinheitControl))
+                listeLinks.Add(DirectCast(p_AusgangsEinheit.LinkerNachbar, GeneratorEinheitControl))
                 For Each einheitLinks In listeLinks
                     ' If the gap matches none of the branches below, the side keeps Unbekannt.
                     statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
@@ -88,9 +88,9 @@ Namespace Zenlalio.Modulfeld
             End If
 
             '# Rechts prüfen
-            If p_AusgangsEinheit.HatNachbarRechts Then
+            If p_AusgangsEinheit.hatRechtenNachbar Then
                 listeRechts = New List(Of GeneratorEinheitControl)
-                listeRechts.Add(DirectCast(p_AusgangsEinheit.NachbarRechts, GeneratorEinheitControl))
+                listeRechts.Add(DirectCast(p_AusgangsEinheit.RechterNachbar, GeneratorEinheitControl))
                 For Each einheitRechts In listeRechts
                     statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
@@ -130,9 +130,9 @@ Namespace Zenlalio.Modulfeld
             End If
 
             '# Oben prüfen
-            If p_AusgangsEinheit.HatNachbarOben Then
+            If p_AusgangsEinheit.hatOberenNachbar Then
                 listeOben = New List(Of GeneratorEinheitControl)
-                listeOben.Add(DirectCast(p_AusgangsEinheit.NachbarOben, GeneratorEinheitControl))
+                listeOben.Add(DirectCast(p_AusgangsEinheit.ObererNachbar, GeneratorEinheitControl))
                 For Each einheitOben In listeOben
                     statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
@@ -173,9 +173,9 @@ Namespace Zenlalio.Modulfeld
             End If
 
             '# Unten prüfen
-            If p_AusgangsEinheit.HatNachbarUnten Then
+            If p_AusgangsEinheit.hatUnterenNachbar Then
                 listeUnten = New List(Of GeneratorEinheitControl)
-                listeUnten.Add(DirectCast(p_AusgangsEinheit.NachbarUnten, GeneratorEinheitControl))
+                listeUnten.Add(DirectCast(p_AusgangsEinheit.UntererNachbar, GeneratorEinheitControl))
                 For Each einheitUnten In listeUnten
                     statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen

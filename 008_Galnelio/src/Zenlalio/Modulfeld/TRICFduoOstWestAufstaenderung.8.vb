@@ -115,14 +115,14 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             Dim generatorEinheitList As New SortedList(Of Integer, GeneratorEinheitControl)
             For Each pvModulSpalte In pvModulListeSpalte
                 Dim generatorEinheitStartControl As GeneratorEinheitControl = CType(pvModulSpalte.GeneratorEinheit, GeneratorEinheitControl)
-                If Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.GeneratorEinheitID) Then
-                    generatorEinheitList.Add(generatorEinheitStartControl.GeneratorEinheitID, generatorEinheitStartControl)
+                If Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.ID) Then
+                    generatorEinheitList.Add(generatorEinheitStartControl.ID, generatorEinheitStartControl)
                 End If
-                If generatorEinheitStartControl.HatNachbarModulUnten AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.NachbarModulUnten.GeneratorEinheitID) Then
-                    generatorEinheitList.Add(generatorEinheitStartControl.NachbarModulUnten.GeneratorEinheitID, CType(generatorEinheitStartControl.NachbarModulUnten, GeneratorEinheitControl))
+                If generatorEinheitStartControl.hatUnterenNachbar AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.UntererNachbar.ID) Then
+                    generatorEinheitList.Add(generatorEinheitStartControl.UntererNachbar.ID, CType(generatorEinheitStartControl.UntererNachbar, GeneratorEinheitControl))
                 End If
-                If generatorEinheitStartControl.HatNachbarModulRechts AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.NachbarModulRechts.GeneratorEinheitID) Then
-                    generatorEinheitList.Add(generatorEinheitStartControl.NachbarModulRechts.GeneratorEinheitID, CType(generatorEinheitStartControl.NachbarModulRechts, GeneratorEinheitControl))
+                If generatorEinheitStartControl.hatRechtenNachbar AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitStartControl.RechterNachbar.ID) Then
+                    generatorEinheitList.Add(generatorEinheitStartControl.RechterNachbar.ID, CType(generatorEinheitStartControl.RechterNachbar, GeneratorEinheitControl))
                 End If
             Next
             ' Works on a copy because adding to generatorEinheitList while looping over its Values
@@ -132,8 +132,8 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             For Each generatorEinheitEndControl In generatorEinheitControlList
                 ' Only one step upward from the units found so far; a neighbour's own neighbours
                 ' are not followed.
-                If generatorEinheitEndControl.HatNachbarModulOben AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitEndControl.NachbarModulOben.GeneratorEinheitID) Then
-                    generatorEinheitList.Add(generatorEinheitEndControl.NachbarModulOben.GeneratorEinheitID, CType(generatorEinheitEndControl.NachbarModulOben, GeneratorEinheitControl))
+                If generatorEinheitEndControl.hatOberenNachbar AndAlso Not generatorEinheitList.ContainsKey(generatorEinheitEndControl.ObererNachbar.ID) Then
+                    generatorEinheitList.Add(generatorEinheitEndControl.ObererNachbar.ID, CType(generatorEinheitEndControl.ObererNachbar, GeneratorEinheitControl))
                 End If
             Next
             For Each zweite In generatorEinheitList.Values
@@ -158,22 +158,22 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             Dim generatorEinheitControlDictionary As New SortedList(Of Integer, GeneratorEinheitControl)
             For Each pvModulkey In pvModulListeSpalte
                 Dim generatorEinheitStartControl As GeneratorEinheitControl = CType(pvModulkey.GeneratorEinheit, GeneratorEinheitControl)
-                If Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.GeneratorEinheitID) Then
-                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.GeneratorEinheitID, generatorEinheitStartControl)
+                If Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.ID) Then
+                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.ID, generatorEinheitStartControl)
                 End If
-                If generatorEinheitStartControl.HatNachbarModulUnten AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.NachbarModulUnten.GeneratorEinheitID) Then
-                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.NachbarModulUnten.GeneratorEinheitID, CType(generatorEinheitStartControl.NachbarModulUnten, GeneratorEinheitControl))
+                If generatorEinheitStartControl.hatUnterenNachbar AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.UntererNachbar.ID) Then
+                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.UntererNachbar.ID, CType(generatorEinheitStartControl.UntererNachbar, GeneratorEinheitControl))
                 End If
-                If generatorEinheitStartControl.HatNachbarModulRechts AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.NachbarModulRechts.GeneratorEinheitID) Then
-                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.NachbarModulRechts.GeneratorEinheitID, CType(generatorEinheitStartControl.NachbarModulRechts, GeneratorEinheitControl))
+                If generatorEinheitStartControl.hatRechtenNachbar AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitStartControl.RechterNachbar.ID) Then
+                    generatorEinheitControlDictionary.Add(generatorEinheitStartControl.RechterNachbar.ID, CType(generatorEinheitStartControl.RechterNachbar, GeneratorEinheitControl))
                 End If
             Next
             Dim generatorEinheitControlList As New List(Of GeneratorEinheitControl)
             generatorEinheitControlList.AddRange(generatorEinheitControlDictionary.Values)
             ' Works on a copy for the same reason as above. Adds only one step of left neighbours.
             For Each generatorEinheitEndControl In generatorEinheitControlList
-                If generatorEinheitEndControl.HatNachbarModulLinks AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitEndControl.NachbarModulLinks.GeneratorEinheitID) Then
-                    generatorEinheitControlDictionary.Add(generatorEinheitEndControl.NachbarModulLinks.GeneratorEinheitID, CType(generatorEinheitEndControl.NachbarModulLinks, GeneratorEinheitControl))
+                If generatorEinheitEndControl.hatLinkenNachbar AndAlso Not generatorEinheitControlDictionary.ContainsKey(generatorEinheitEndControl.LinkerNachbar.ID) Then
+                    generatorEinheitControlDictionary.Add(generatorEinheitEndControl.LinkerNachbar.ID, CType(generatorEinheitEndControl.LinkerNachbar, GeneratorEinheitControl))
                 End If
             Next
             For Each generatorEinheitControlTemp In generatorEinheitControlDictionary.Values

@@ -196,20 +196,20 @@ Partial Public Class TRICFduoOstWestAufstaenderung
         ' links, rechts. The other sides are skipped even if they also border a unit.
         If p_Einheit.StatusAbstandOben = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
             'oben grenzt eine Einheit an, dann die Nachbarn links und rechts pruefen
-            If p_Einheit.HatEinheitLinks AndAlso p_Einheit.EinheitLinks.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
-            If p_Einheit.HatEinheitRechts AndAlso p_Einheit.EinheitRechts.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatLinkenNachbar AndAlso p_Einheit.LinkerNachbar.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatRechtenNachbar AndAlso p_Einheit.RechterNachbar.StatusAbstandOben >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
         ElseIf p_Einheit.StatusAbstandUnten = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
             'unten grenzt eine Einheit an, dann die Nachbarn links und rechts pruefen
-            If p_Einheit.HatEinheitLinks AndAlso p_Einheit.EinheitLinks.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
-            If p_Einheit.HatEinheitRechts AndAlso p_Einheit.EinheitRechts.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatLinkenNachbar AndAlso p_Einheit.LinkerNachbar.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatRechtenNachbar AndAlso p_Einheit.RechterNachbar.StatusAbstandUnten >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
         ElseIf p_Einheit.StatusAbstandLinks = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
             'links grenzt eine Einheit an, dann die Nachbarn oben und unten pruefen
-            If p_Einheit.HatEinheitOben AndAlso p_Einheit.EinheitOben.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
-            If p_Einheit.HatEinheitUnten AndAlso p_Einheit.EinheitUnten.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatOberenNachbar AndAlso p_Einheit.ObererNachbar.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatUnterenNachbar AndAlso p_Einheit.UntererNachbar.StatusAbstandLinks >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
         ElseIf p_Einheit.StatusAbstandRechts = EnumStatusAbstaende.GleichModulEinheitAbmessung Then
             'rechts grenzt eine Einheit an, dann die Nachbarn oben und unten pruefen
-            If p_Einheit.HatEinheitOben AndAlso p_Einheit.EinheitOben.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
-            If p_Einheit.HatEinheitUnten AndAlso p_Einheit.EinheitUnten.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatOberenNachbar AndAlso p_Einheit.ObererNachbar.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
+            If p_Einheit.hatUnterenNachbar AndAlso p_Einheit.UntererNachbar.StatusAbstandRechts >= EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter Then Return True
         End If
 
         ' Also reached when no side borders another unit.
