@@ -56,7 +56,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 ' The gap is rounded to whole centimetres before any comparison. An overlap gives
                 ' a negative gap, which ends up as Kleiner1Meter unless it lies within tolerance
                 ' of the normal gap.
-                _AbstandLinks = Math.Round(p_AusgangsEinheit.Links_cm - _NachbarLinks.Rechts_cm)
+                _AbstandLinks = Math.Round(p_AusgangsEinheit.Left_cm - _NachbarLinks.Right_cm)
 
                 ' The order of checks matters: the normal gap is tested before the 1 m limit, so a
                 ' normal gap under 1 m still counts as Normal. The horizontal tolerance is 1 cm.
@@ -64,7 +64,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusLinks = EnumStatusAbstaende.Normal
                 ElseIf _AbstandLinks < 100 Then
                     _StatusLinks = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandLinks - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
+                ElseIf Math.Abs(_AbstandLinks - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Width_cm)) <= 1 Then
                     _StatusLinks = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandLinks) Then
                     _StatusLinks = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -97,13 +97,13 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 _StatusRechts = EnumStatusAbstaende.Unbekannt
                 ' This mirrors the left side: the neighbour's left edge minus this unit's right
                 ' edge.
-                _AbstandRechts = Math.Round(_NachbarRechts.Links_cm - p_AusgangsEinheit.Rechts_cm)
+                _AbstandRechts = Math.Round(_NachbarRechts.Left_cm - p_AusgangsEinheit.Right_cm)
 
                 If Math.Abs(_AbstandRechts - p_AbsandHorizontal_cm) <= 1 Then
                     _StatusRechts = EnumStatusAbstaende.Normal
                 ElseIf _AbstandRechts < 100 Then
                     _StatusRechts = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandRechts - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
+                ElseIf Math.Abs(_AbstandRechts - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Width_cm)) <= 1 Then
                     _StatusRechts = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandRechts) Then
                     _StatusRechts = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -131,7 +131,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 _StatusOben = EnumStatusAbstaende.Unbekannt
                 ' The gap is positive when the neighbour's bottom edge has a smaller value than
                 ' this unit's top edge.
-                _AbstandOben = Math.Round(p_AusgangsEinheit.Oben_cm - _NachbarOben.Bottom_cm)
+                _AbstandOben = Math.Round(p_AusgangsEinheit.Top_cm - _NachbarOben.Bottom_cm)
 
                 ' Vertical checks use a 5 cm tolerance instead of 1 cm. For example, a normal gap
                 ' of 30 and a height of 150 give the one-unit gap 210 ±5 cm.
@@ -139,7 +139,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusOben = EnumStatusAbstaende.Normal
                 ElseIf _AbstandOben < 100 Then
                     _StatusOben = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandOben - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
+                ElseIf Math.Abs(_AbstandOben - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Height_cm)) <= 5 Then
                     _StatusOben = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandOben) Then
                     _StatusOben = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -167,13 +167,13 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 _StatusUnten = EnumStatusAbstaende.Unbekannt
                 ' This mirrors the top side: the neighbour's top edge minus this unit's bottom
                 ' edge.
-                _AbstandUnten = Math.Round(_NachbarUnten.Oben_cm - p_AusgangsEinheit.Bottom_cm)
+                _AbstandUnten = Math.Round(_NachbarUnten.Top_cm - p_AusgangsEinheit.Bottom_cm)
 
                 If Math.Abs(_AbstandUnten - p_AbstandVertikal_cm) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.Normal
                 ElseIf _AbstandUnten < 100 Then
                     _StatusUnten = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandUnten - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
+                ElseIf Math.Abs(_AbstandUnten - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Height_cm)) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandUnten) Then
                     _StatusUnten = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter

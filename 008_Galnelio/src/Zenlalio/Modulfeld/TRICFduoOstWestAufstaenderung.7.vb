@@ -50,7 +50,7 @@ Namespace Zenlalio.Modulfeld
                     ' If the gap matches none of the branches below, the side keeps Unbekannt.
                     statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
-                    abstandLinks = Math.Abs(p_AusgangsEinheit.Left - einheitLinks.Right)
+                    abstandLinks = Math.Abs(p_AusgangsEinheit.Left_cm - einheitLinks.Right_cm)
 
                     ' The order of the branches decides the class. A gap within 1 of the set gap
                     ' is Normal, even when it is under 100.
@@ -58,7 +58,7 @@ Namespace Zenlalio.Modulfeld
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                     ElseIf abstandLinks < 100 Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(abstandLinks - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.ModulBreite)) <= 1 Then
+                    ElseIf Math.Abs(abstandLinks - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.Width_cm)) <= 1 Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, abstandLinks) Then
                         statusLinks = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -94,7 +94,7 @@ Namespace Zenlalio.Modulfeld
                 For Each einheitRechts In listeRechts
                     statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
-                    abstandRechts = Math.Abs(einheitRechts.Left - p_AusgangsEinheit.Right)
+                    abstandRechts = Math.Abs(einheitRechts.Left_cm - p_AusgangsEinheit.Right_cm)
 
                     ' Same ±1 horizontal tolerance as the left side. Both sides must stay in step
                     ' when either one is changed.
@@ -102,7 +102,7 @@ Namespace Zenlalio.Modulfeld
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                     ElseIf abstandRechts < 100 Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(abstandRechts - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.ModulBreite)) <= 1 Then
+                    ElseIf Math.Abs(abstandRechts - ((p_AbsandHorizontal_cm * 2) + p_AusgangsEinheit.Width_cm)) <= 1 Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, abstandRechts) Then
                         statusRechts = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -136,14 +136,14 @@ Namespace Zenlalio.Modulfeld
                 For Each einheitOben In listeOben
                     statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
-                    abstandOben = Math.Abs(p_AusgangsEinheit.Top - einheitOben.Bottom)
+                    abstandOben = Math.Abs(p_AusgangsEinheit.Top_cm - einheitOben.Bottom_cm)
 
                     ' Vertical gaps allow a tolerance of 5 instead of 1.
                     If Math.Abs(abstandOben - p_AbstandVertikal_cm) <= 5 Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                     ElseIf abstandOben < 100 Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(abstandOben - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.ModulHöhe)) <= 5 Then
+                    ElseIf Math.Abs(abstandOben - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.Height_cm)) <= 5 Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, abstandOben) Then
                         statusOben = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -179,7 +179,7 @@ Namespace Zenlalio.Modulfeld
                 For Each einheitUnten In listeUnten
                     statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                     '# Werte berechnen
-                    abstandUnten = Math.Abs(einheitUnten.Top - p_AusgangsEinheit.Bottom)
+                    abstandUnten = Math.Abs(einheitUnten.Top_cm - p_AusgangsEinheit.Bottom_cm)
 
                     ' Same ±5 vertical tolerance as the top side. Both must stay in step when
                     ' either one is changed.
@@ -187,7 +187,7 @@ Namespace Zenlalio.Modulfeld
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                     ElseIf abstandUnten < 100 Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(abstandUnten - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.ModulHöhe)) <= 5 Then
+                    ElseIf Math.Abs(abstandUnten - ((p_AbstandVertikal_cm * 2) + p_AusgangsEinheit.Height_cm)) <= 5 Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, abstandUnten) Then
                         statusUnten = Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
