@@ -36,7 +36,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                 ' Math.Abs gives the size of the gap, so an overlap also yields a positive
                 ' distance.
-                l_distanz = Math.Abs(p_AusgangsModul.X - l_Modul2.XRechts)
+                l_distanz = Math.Abs(p_AusgangsModul.Left_cm - l_Modul2.Right_cm)
 
                 ' The order of these checks matters. A gap within ±1 cm of the configured spacing
                 ' is Normal, even when that spacing is 100 cm or more.
@@ -82,7 +82,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                 ' Same as the left side, mirrored: this gap runs from the module's right edge to
                 ' the neighbour's left edge.
-                l_distanz = Math.Abs(l_Modul2.X - p_AusgangsModul.XRechts)
+                l_distanz = Math.Abs(l_Modul2.Left_cm - p_AusgangsModul.Right_cm)
 
                 If Math.Abs(l_distanz - p_AbsandHorizontal_cm) <= 1 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Normal
@@ -123,13 +123,13 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
                 ' Vertical gap from the neighbour's lower edge to this module's top. It is checked
                 ' against the vertical spacing and module height.
-                l_distanz = Math.Abs(p_AusgangsModul.Y - l_Modul2.YUnten)
+                l_distanz = Math.Abs(p_AusgangsModul.Top_cm - l_Modul2.Bottom_cm)
 
                 If Math.Abs(l_distanz - p_AbstandVertikal_cm) <= 1 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                 ElseIf l_distanz < 100 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(l_distanz - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.ModulHoehe_mm / 10)) <= 1 Then
+                ElseIf Math.Abs(l_distanz - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.ModulLaenge_mm / 10)) <= 1 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf InBereich(100, 500, l_distanz) Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -161,13 +161,13 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 If l_Modul2 Is Nothing Then Continue For
 
                 l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
-                l_distanz = Math.Abs(l_Modul2.Y - p_AusgangsModul.YUnten)
+                l_distanz = Math.Abs(l_Modul2.Top_cm - p_AusgangsModul.Bottom_cm)
 
                 If Math.Abs(l_distanz - p_AbstandVertikal_cm) <= 1 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Normal
                 ElseIf l_distanz < 100 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(l_distanz - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.ModulHoehe_mm / 10)) <= 1 Then
+                ElseIf Math.Abs(l_distanz - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.ModulLaenge_mm / 10)) <= 1 Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf InBereich(100, 500, l_distanz) Then
                     l_AbstandStatus = Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter

@@ -60,9 +60,9 @@ Partial Public Class TRICFboxSuedAufstaenderung
         ' from left to right.
         Dim lst_ausgewaehlteModule As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.PVModul)) = (From m In PvModule
                                                                                                        Where m.Top_cm > p_ObereBegrenzung_cm AndAlso
-                                                                                                             m.AbsolutePosition_cmLinks > p_LinkeBegrenzung_cm AndAlso
-                                                                                                             m.AbsolutePosition_cmLinks < p_RechteBegrenzung_cm
-                                                                                                       Order By m.AbsolutePosition_cmLinks
+                                                                                                             m.Left_cm > p_LinkeBegrenzung_cm AndAlso
+                                                                                                             m.Left_cm < p_RechteBegrenzung_cm
+                                                                                                       Order By m.Left_cm
                                                                                                        Group By zeile = m.Top_cm Into g = Group
                                                                                      Order By zeile).ToDictionary(Function(S) S.zeile, Function(M) M.g.ToList)
 
@@ -100,7 +100,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Dim lst_ausgewaehlteModule As Dictionary(Of Single, List(Of Galnelio.Dachzeichnung.Controls.PVModul)) = (From m In PvModule
                                                                                                        Where TypeOf m Is Zenlalio.Dachzeichnung.Controls.PVModulTRICF AndAlso
                                                                                                              CType(m, Zenlalio.Dachzeichnung.Controls.PVModulTRICF).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung
-                                                                                                       Order By m.AbsolutePosition_cmLinks
+                                                                                                       Order By m.Left_cm
                                                                                                        Group By zeile = m.Top_cm Into g = Group
                                                                                      Order By zeile).ToDictionary(Function(S) S.zeile, Function(M) M.g.ToList)
 

@@ -40,7 +40,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -80,7 +80,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -117,7 +117,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -154,7 +154,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
