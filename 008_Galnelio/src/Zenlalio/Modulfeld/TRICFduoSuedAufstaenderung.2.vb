@@ -19,7 +19,7 @@ Namespace Zenlalio.Modulfeld
             ' Grouping uses the exact Y_Oben_mm value, so modules that differ by any fraction of a
             ' millimetre land in different rows. Within a group, modules keep the order they have
             ' in PvModule, and the cuts below follow that order.
-            Dim p As Dictionary(Of Single, List(Of PVModul)) = (From pv In PvModule Order By pv.Y_Oben_mm Group By pv.Y_Oben_mm Into g = Group Order By Y_Oben_mm Select Y_Oben_mm, g).ToDictionary(Function(z) z.Y_Oben_mm, Function(z) z.g.ToList)
+            Dim p As Dictionary(Of Single, List(Of PVModul)) = (From pv In PvModule Order By pv.Top_cm * 10 Group By Y_Oben_mm = pv.Top_cm * 10 Into g = Group Order By Y_Oben_mm Select Y_Oben_mm, g).ToDictionary(Function(z) z.Y_Oben_mm, Function(z) z.g.ToList)
 
             For Each pvs In p.Values
                 ' Only entries with Ist_Modul count here, so a group of one module plus non-module
@@ -77,7 +77,7 @@ Namespace Zenlalio.Modulfeld
         <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
         Protected Overrides Function getModulSpaltenVonLinks() As SortedDictionary(Of Double, System.Collections.Generic.List(Of ModulSpalte))
             Dim ModulSpaltenVonLinks As New SortedDictionary(Of Double, List(Of ModulSpalte))
-            Dim p As Dictionary(Of Single, List(Of PVModul)) = (From pv In PvModule Order By pv.X_Links_mm Group By pv.X_Links_mm Into g = Group Order By X_Links_mm Select X_Links_mm, g).ToDictionary(Function(z) z.X_Links_mm, Function(z) z.g.ToList)
+            Dim p As Dictionary(Of Single, List(Of PVModul)) = (From pv In PvModule Order By pv.Left_cm * 10 Group By X_Links_mm = pv.Left_cm * 10 Into g = Group Order By X_Links_mm Select X_Links_mm, g).ToDictionary(Function(z) z.X_Links_mm, Function(z) z.g.ToList)
 
             For Each pvs In p.Values
                 Dim cnt As Integer = (From pv In pvs Where pv.Ist_Modul).Count
