@@ -90,7 +90,7 @@ Namespace Welvotia.Modulfeld
             End If
 
             ' Modul liegt am unteren Rand
-            If p_pvm.Bottom_cm * 10 > Me.RoofElemente.DachHoehe - Me.Modulabstand_Piste * 1000 Then
+            If p_pvm.Bottom_cm * 10 > Me.RoofElemente.DachHoehe_mm - Me.Modulabstand_Piste * 1000 Then
                 unten = True
             End If
 

@@ -17,7 +17,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
     Private Sub AbstaendePruefen(ByVal p_AusgangsModul As PVModulTRICF, ByVal p_AbstandVertikal_cm As Double, ByVal p_AbsandHorizontal_cm As Double)
 
         ' A side with no neighbour at all gets Groesser5Meter outright.
-        If p_AusgangsModul.HatLinkenNachbarn Then
+        If p_AusgangsModul.hatLinkenNachbar Then
             ' The loop walks a new list filled from LinkeNachbarn rather than the module's own
             ' collection.
             Dim NachbarnLinks As New List(Of PVModul)
@@ -65,7 +65,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatRechtenNachbarn Then
+        If p_AusgangsModul.hatRechtenNachbar Then
             Dim NachbarnRechts As New List(Of PVModul)
             NachbarnRechts.AddRange(p_AusgangsModul.RechteNachbarn)
             For Each ModulRechts In NachbarnRechts
@@ -102,7 +102,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatOberenNachbarn Then
+        If p_AusgangsModul.hatOberenNachbar Then
             Dim NachbarnOben As New List(Of PVModul)
             NachbarnOben.AddRange(p_AusgangsModul.ObereNachbarn)
             For Each ModulOben In NachbarnOben
@@ -139,7 +139,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatUnterenNachbarn Then
+        If p_AusgangsModul.hatUnterenNachbar Then
             Dim NachbarnUnten As New List(Of PVModul)
             NachbarnUnten.AddRange(p_AusgangsModul.UntereNachbarn)
             For Each ModulUnten In NachbarnUnten
