@@ -27,7 +27,7 @@ Partial Public Class FrmPVSpeicher
             ' is taken.
             For Each pvSelected In m_PVSpeicherListBenutzer
                 If pvSelected.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSelected.Hersteller.Name = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                    AndAlso pvSelected.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
 
                     pvCopy = CType(pvSelected.Clone(), PvSpeicher)
 
@@ -66,7 +66,7 @@ Partial Public Class FrmPVSpeicher
         Dim istKopie As Boolean
         Dim kopieText As Object
 
-        kopieText = "" & uebersetze("") & ""
+        kopieText = "" & Galnelio.Sprache.Language.getText("") & ""
         istKopie = False
         ' Name is only checked for the marker here; it is never renamed below.
         istKopie = p_newPVspeicher.ArtikelText.Bezeichnung.IndexOf(kopieText) <> -1 _
@@ -121,7 +121,7 @@ Partial Public Class FrmPVSpeicher
                         m_aktuelzuEditierendesPVSpeicher = Nothing
                         zeigePVSpeicherAn(Nothing)
                     End If
-                    If ModMsgBox.MsgBox(uebersetze(""), MsgBoxStyle.YesNo, uebersetze(""), 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                    If ModMsgBox.MsgBox(Galnelio.Sprache.Language.getText(""), MsgBoxStyle.YesNo, Galnelio.Sprache.Language.getText(""), 0UI, 0US, 0) = MsgBoxResult.Yes Then
                         m_PVSpeicherListBenutzer.Remove(pvSelected)
                         setStatus(m_toString(""))
                     End If
@@ -157,7 +157,7 @@ Partial Public Class FrmPVSpeicher
             Dim pvSpeicherEintrag As PvSpeicher
             For Each pvSpeicherEintrag In m_PVSpeicherListBenutzer
                 If pvSpeicherEintrag.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSpeicherEintrag.Hersteller.Name = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                    AndAlso pvSpeicherEintrag.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
 
                     m_aktuelzuEditierendesPVSpeicher = pvSpeicherEintrag
                     Call zeigePVSpeicherAn(pvSpeicherEintrag)

@@ -18,7 +18,7 @@ Partial Public Module ModPVscout
 
         ' The list is created lazily because a reset leaves it as Nothing.
         If g_projekt.Stückliste Is Nothing Then
-            g_projekt.Stückliste = New Galnelio.Stueckliste.BillOfMaterialsListe
+            g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
         End If
 
         If olddata IsNot Nothing Then
@@ -36,10 +36,10 @@ Partial Public Module ModPVscout
         ' refreshed even when nothing was added.
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
-        statusmessage = StatusMonitor.pruefeMessage(StatusMonitor.Message.HINWEISE_STUECKLISTE)
+        statusmessage = StatusMonitor.Message.HINWEISE_STUECKLISTE
         statusobje = New StatusMonitor.Objekt(statusmessage, StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS)
-        StatusMonitor.SchreibeHinweis(GlobaleFunktionen.callstack(), getHinweisText(99))
-        StatusMonitor.AdminPruefung(GlobaleFunktionen.callstack(), statusobje)
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), New StatusMonitor.Objekt(getHinweisText(99), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), statusobje)
 
     End Sub
 
@@ -119,11 +119,11 @@ Partial Public Module ModPVscout
     Private Sub g_dlgMain_SetzeStuecklisteZurueck(sender As Object, e As Object, p_func As Object)
         ' Setting the list to Nothing is enough to empty it, because the next add creates a new
         ' one.
-        g_projekt.Stückliste = Nothing
+        g_projekt.StueckListe = Nothing
 
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 
-        StatusMonitor.SchreibeHinweis(GlobaleFunktionen.callstack(), getHinweisText(98))
+        StatusMonitor.EventHandling.setStatusMonitorSub(GlobaleFunktionen.callstack(), New StatusMonitor.Objekt(getHinweisText(98), StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS))
     End Sub
 
 
@@ -144,8 +144,8 @@ Partial Public Module ModPVscout
         spaltenTitel = p_TextKex
 
         If spaltenTitel = "BEZEICHNUNG" Then
-            If p_item.artikel.Bezeichnung.IndexOf("BEZEICHNUNG_MARKER") = -1 Then
-                p_txt = sepFuegeAnStringAn(p_txt, bereinigeText(p_item.artikel.Bezeichnung), p_sep)
+            If p_item.artikel.getBeschreibung1().IndexOf("BEZEICHNUNG_MARKER") = -1 Then
+                p_txt = sepFuegeAnStringAn(p_txt, bereinigeText(p_item.artikel.getBeschreibung1()), p_sep)
             Else
                 p_txt = sepFuegeAnStringAn(p_txt, getLangText("BEZEICHNUNG_ERSATZ"), p_sep)
             End If
