@@ -43,11 +43,11 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         Next
 
         'Links
-        If p_AusgangsEinheit.HatNachbarLinks Then
+        If p_AusgangsEinheit.hatLinkenNachbar Then
             _ListeLinks = New List(Of GeneratorEinheitControl)
             ' The list only ever holds one neighbour. CType throws if the neighbour is not a
             ' GeneratorEinheitControl.
-            _ListeLinks.Add(CType(p_AusgangsEinheit.NachbarLinks, GeneratorEinheitControl))
+            _ListeLinks.Add(CType(p_AusgangsEinheit.LinkerNachbar, GeneratorEinheitControl))
 
             For Each _NachbarLinks In _ListeLinks
                 ' If no branch below matches, the side keeps Unbekannt when merged into the stored
@@ -56,7 +56,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 ' The gap is rounded to whole centimetres before any comparison. An overlap gives
                 ' a negative gap, which ends up as Kleiner1Meter unless it lies within tolerance
                 ' of the normal gap.
-                _AbstandLinks = Math.Round(p_AusgangsEinheit.Links_cm - _NachbarLinks.Rechts_cm)
+                _AbstandLinks = Math.Round(p_AusgangsEinheit.Left_cm - _NachbarLinks.Right_cm)
 
                 ' The order of checks matters: the normal gap is tested before the 1 m limit, so a
                 ' normal gap under 1 m still counts as Normal. The horizontal tolerance is 1 cm.
@@ -64,7 +64,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusLinks = EnumStatusAbstaende.Normal
                 ElseIf _AbstandLinks < 100 Then
                     _StatusLinks = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandLinks - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
+                ElseIf Math.Abs(_AbstandLinks - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Width_cm)) <= 1 Then
                     _StatusLinks = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandLinks) Then
                     _StatusLinks = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -89,21 +89,21 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Rechts
-        If p_AusgangsEinheit.HatNachbarRechts Then
+        If p_AusgangsEinheit.hatRechtenNachbar Then
             _ListeRechts = New List(Of GeneratorEinheitControl)
-            _ListeRechts.Add(CType(p_AusgangsEinheit.NachbarRechts, GeneratorEinheitControl))
+            _ListeRechts.Add(CType(p_AusgangsEinheit.RechterNachbar, GeneratorEinheitControl))
 
             For Each _NachbarRechts In _ListeRechts
                 _StatusRechts = EnumStatusAbstaende.Unbekannt
                 ' This mirrors the left side: the neighbour's left edge minus this unit's right
                 ' edge.
-                _AbstandRechts = Math.Round(_NachbarRechts.Links_cm - p_AusgangsEinheit.Rechts_cm)
+                _AbstandRechts = Math.Round(_NachbarRechts.Left_cm - p_AusgangsEinheit.Right_cm)
 
                 If Math.Abs(_AbstandRechts - p_AbsandHorizontal_cm) <= 1 Then
                     _StatusRechts = EnumStatusAbstaende.Normal
                 ElseIf _AbstandRechts < 100 Then
                     _StatusRechts = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandRechts - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Breite_cm)) <= 1 Then
+                ElseIf Math.Abs(_AbstandRechts - (p_AbsandHorizontal_cm * 2 + p_AusgangsEinheit.Width_cm)) <= 1 Then
                     _StatusRechts = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandRechts) Then
                     _StatusRechts = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -123,15 +123,15 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Oben
-        If p_AusgangsEinheit.HatNachbarOben Then
+        If p_AusgangsEinheit.hatOberenNachbar Then
             _ListeOben = New List(Of GeneratorEinheitControl)
-            _ListeOben.Add(CType(p_AusgangsEinheit.NachbarOben, GeneratorEinheitControl))
+            _ListeOben.Add(CType(p_AusgangsEinheit.ObererNachbar, GeneratorEinheitControl))
 
             For Each _NachbarOben In _ListeOben
                 _StatusOben = EnumStatusAbstaende.Unbekannt
                 ' The gap is positive when the neighbour's bottom edge has a smaller value than
                 ' this unit's top edge.
-                _AbstandOben = Math.Round(p_AusgangsEinheit.Oben_cm - _NachbarOben.Unten_cm)
+                _AbstandOben = Math.Round(p_AusgangsEinheit.Top_cm - _NachbarOben.Bottom_cm)
 
                 ' Vertical checks use a 5 cm tolerance instead of 1 cm. For example, a normal gap
                 ' of 30 and a height of 150 give the one-unit gap 210 ±5 cm.
@@ -139,7 +139,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     _StatusOben = EnumStatusAbstaende.Normal
                 ElseIf _AbstandOben < 100 Then
                     _StatusOben = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandOben - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
+                ElseIf Math.Abs(_AbstandOben - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Height_cm)) <= 5 Then
                     _StatusOben = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandOben) Then
                     _StatusOben = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -159,21 +159,21 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         End If
 
         'Unten
-        If p_AusgangsEinheit.HatNachbarUnten Then
+        If p_AusgangsEinheit.hatUnterenNachbar Then
             _ListeUnten = New List(Of GeneratorEinheitControl)
-            _ListeUnten.Add(CType(p_AusgangsEinheit.NachbarUnten, GeneratorEinheitControl))
+            _ListeUnten.Add(CType(p_AusgangsEinheit.UntererNachbar, GeneratorEinheitControl))
 
             For Each _NachbarUnten In _ListeUnten
                 _StatusUnten = EnumStatusAbstaende.Unbekannt
                 ' This mirrors the top side: the neighbour's top edge minus this unit's bottom
                 ' edge.
-                _AbstandUnten = Math.Round(_NachbarUnten.Oben_cm - p_AusgangsEinheit.Unten_cm)
+                _AbstandUnten = Math.Round(_NachbarUnten.Top_cm - p_AusgangsEinheit.Bottom_cm)
 
                 If Math.Abs(_AbstandUnten - p_AbstandVertikal_cm) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.Normal
                 ElseIf _AbstandUnten < 100 Then
                     _StatusUnten = EnumStatusAbstaende.Kleiner1Meter
-                ElseIf Math.Abs(_AbstandUnten - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Hoehe_cm)) <= 5 Then
+                ElseIf Math.Abs(_AbstandUnten - (p_AbstandVertikal_cm * 2 + p_AusgangsEinheit.Height_cm)) <= 5 Then
                     _StatusUnten = EnumStatusAbstaende.GleichModulEinheitAbmessung
                 ElseIf liegtZwischen(100, 500, _AbstandUnten) Then
                     _StatusUnten = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter

@@ -17,7 +17,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
     Private Sub AbstaendePruefen(ByVal p_AusgangsModul As PVModulTRICF, ByVal p_AbstandVertikal_cm As Double, ByVal p_AbsandHorizontal_cm As Double)
 
         ' A side with no neighbour at all gets Groesser5Meter outright.
-        If p_AusgangsModul.HatLinkenNachbarn Then
+        If p_AusgangsModul.hatLinkenNachbar Then
             ' The loop walks a new list filled from LinkeNachbarn rather than the module's own
             ' collection.
             Dim NachbarnLinks As New List(Of PVModul)
@@ -40,7 +40,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -65,7 +65,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatRechtenNachbarn Then
+        If p_AusgangsModul.hatRechtenNachbar Then
             Dim NachbarnRechts As New List(Of PVModul)
             NachbarnRechts.AddRange(p_AusgangsModul.RechteNachbarn)
             For Each ModulRechts In NachbarnRechts
@@ -80,7 +80,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbsandHorizontal_cm * 2 + p_AusgangsModul.Breite_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -102,7 +102,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatOberenNachbarn Then
+        If p_AusgangsModul.hatOberenNachbar Then
             Dim NachbarnOben As New List(Of PVModul)
             NachbarnOben.AddRange(p_AusgangsModul.ObereNachbarn)
             For Each ModulOben In NachbarnOben
@@ -117,7 +117,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
@@ -139,7 +139,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
             p_AusgangsModul.StatusAbstandOben = EnumStatusAbstaende.Groesser5Meter
         End If
 
-        If p_AusgangsModul.HatUnterenNachbarn Then
+        If p_AusgangsModul.hatUnterenNachbar Then
             Dim NachbarnUnten As New List(Of PVModul)
             NachbarnUnten.AddRange(p_AusgangsModul.UntereNachbarn)
             For Each ModulUnten In NachbarnUnten
@@ -154,7 +154,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         StatusAbstand = EnumStatusAbstaende.Normal
                     ElseIf Abstand < 100 Then 'kleiner 1m
                         StatusAbstand = EnumStatusAbstaende.Kleiner1Meter
-                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge / 10)) <= 1 Then ' cm
+                    ElseIf Math.Abs(Abstand - (p_AbstandVertikal_cm * 2 + p_AusgangsModul.Laenge_mm / 10)) <= 1 Then ' cm
                         StatusAbstand = EnumStatusAbstaende.GleichModulEinheitAbmessung
                     ElseIf liegtZwischen(100, 500, Abstand) Then 'groesser 1m und kleiner 5 m
                         StatusAbstand = EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter
