@@ -166,6 +166,19 @@ Partial Class PVModul
 
     Public Property HeightMM As Single
 
+    ''' <summary>The module's centre in mm: PositionInMM plus half of sizeInMM.</summary>
+    Public ReadOnly Property Mittelpunkt As Point
+        Get
+            Return Point.Round(New PointF(Me.PositionInMM.X + Me.sizeInMM.Width / 2.0F, Me.PositionInMM.Y + Me.sizeInMM.Height / 2.0F))
+        End Get
+    End Property
+
+    Public ReadOnly Property MittelpunktX As Integer
+        Get
+            Return Me.Mittelpunkt.X
+        End Get
+    End Property
+
     ''' <summary>The module's upper left corner in mm (its PositionInMM).</summary>
     Public ReadOnly Property TopLeftCorner_mm As PointF
         Get
