@@ -127,7 +127,7 @@ Partial Public Class StatischesModulfeldGarleren
                     neue_id = Querlattungen(Querlattungen.Count - 1).ID + 1
                 End If
 
-                Dim neue_dach_konstruktion As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.Zoom / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(lattung.Laenge / 10), 13))
+                Dim neue_dach_konstruktion As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.ScaleFactor / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(lattung.Laenge / 10), 13))
 
                 neue_dach_konstruktion.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_QUERLATTUNG
                 neue_dach_konstruktion.Visible = True
@@ -211,7 +211,7 @@ Partial Public Class StatischesModulfeldGarleren
                     neue_id = Querlattungen(Querlattungen.Count - 1).ID + 1
                 End If
 
-                Dim quer_lattung As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.Zoom / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(zwischen_raum / 10), 13))
+                Dim quer_lattung As New Dachkonstruktion(neue_id, linker_punkt, Me.RoofElemente.ScaleFactor / Me.DatenZeichnung.Zoom, Me.RoofElemente, New SizeF(CSng(zwischen_raum / 10), 13))
 
                 quer_lattung.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.DACHKONSTRUKTION_MITTELQUERLATTUNG
                 quer_lattung.Visible = True

@@ -76,7 +76,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                         position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
-                    Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
+                    Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
                     punkt.Fixiert = True
 
                     Me.BefestigungsPunkte.Add(punkt)
@@ -95,7 +95,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                         position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                     End If
 
-                    Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
+                    Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
                     punkt.Fixiert = True
 
                     Me.BefestigungsPunkte.Add(punkt)
@@ -130,7 +130,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     position = New PointF(CSng(grundSchiene.positionInCM.X + grundSchiene.RailSize.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 End If
 
-                punkt = New RafterPoint(position, Me.Roofelemente.Zoom, Me.Roofelemente, -1, 10)
+                punkt = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
                 punkt.Fixiert = True
 
                 Me.BefestigungsPunkte.Add(punkt)
