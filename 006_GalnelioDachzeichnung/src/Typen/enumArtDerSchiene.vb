@@ -37,4 +37,10 @@ Public Enum enumArtDerSchiene
     Traverse
     Untergrund
     Modultragschiene
+    Gestellsystem
+    LangsSchiene
+    OhneVerbindung
+    Traeger
+    eindimensionaleStuetze
+    eindimensionalerBodenSchiene
 End Enum

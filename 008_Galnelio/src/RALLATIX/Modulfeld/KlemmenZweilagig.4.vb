@@ -6,7 +6,7 @@ Imports PVscout
 
 Namespace RALLATIX.Modulfeld
 Partial Public Class KlemmenZweilagig
-    Inherits Gestellsystem.StatischesModulfeld
+    Inherits PVscout.Gestellsystem.StatischesModulfeld
 
 
 #Region "Private Methoden"
