@@ -80,7 +80,7 @@ Partial Public Class UserGestellsystemVelterex
                 returnValue.Dachbefestigung = Nothing
             End If
 
-            returnValue.SchienenKlemmenTyp = CType(Me.cbSchienenKlemmenTyp.SelectedValue, Velterex.Typ.SchienenKlemmenTyp)
+            returnValue.SchienenKlemmenTyp = CType(Me.comboTypSchieneKlemme.SelectedValue, Velterex.Typ.SchienenKlemmenTyp)
 
             returnValue.Produkt = CType(Me.cbProdukt.SelectedValue, Galnelio.Artikel.Artikel)
 
@@ -110,13 +110,13 @@ Partial Public Class UserGestellsystemVelterex
             ' Roof material and angle type are read only for Variosole. Every other system gets
             ' Nothing.
             If returnValue.GestellsystemArtAufDach = Ixdalio.Typ.GestellsystemArt.VARIOSOLE Then
-                returnValue.MaterialDachkonstruktion = CType(Me.cbMaterialDachkonstruktion.SelectedValue, Velterex.Typ.MaterialDachkonstruktion)
+                returnValue.MaterialDachkonstruktion = CType(Me.comboMaterialUK.SelectedValue, Velterex.Typ.MaterialDachkonstruktion)
             Else
                 returnValue.MaterialDachkonstruktion = Nothing
             End If
 
             If returnValue.GestellsystemArtAufDach = Ixdalio.Typ.GestellsystemArt.VARIOSOLE Then
-                returnValue.WinkelTyp = CType(Me.cbWinkelTyp.SelectedValue, Velterex.Typ.WinkelTyp)
+                returnValue.WinkelTyp = CType(Me.comboWinkeltyp.SelectedValue, Velterex.Typ.WinkelTyp)
             Else
                 returnValue.WinkelTyp = Nothing
             End If
