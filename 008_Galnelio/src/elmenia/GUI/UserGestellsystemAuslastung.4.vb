@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' Rail selections are kept only while the panel tab is active; on any other tab both stay
         ' Nothing and fillSchienen gets no preselection.
-        If tabRegisterkarten.AktiveRegisterkarte.ToUpper() = panelRegisterkarte.Name.ToUpper() Then
+        If userRegisterkarten.AktiveRegisterkarte.ToUpper() = panelRegisterkarte.Name.ToUpper() Then
             ausgewaehlteSchiene = DirectCast(SchieneUnten, Typ.Schienentyp)
             ausgewaehlteSchieneOben = DirectCast(SchieneOben, Typ.Schienentyp)
         End If
@@ -161,14 +161,14 @@ Partial Public Class UserGestellsystemAuslastung
 
     Private Sub initRegisterkarte()
         If Application.RenderWithVisualStyles Then
-            tabRegisterkarten.BackColor = Color.FromArgb(241, 242, 236)
+            userRegisterkarten.BackColor = Color.FromArgb(241, 242, 236)
         End If
-        tabRegisterkarten.addRegisterkarte("281728", "279116")
-        tabRegisterkarten.addRegisterkarte("281804", "280190")
+        userRegisterkarten.addRegisterkarte("281728", "279116")
+        userRegisterkarten.addRegisterkarte("281804", "280190")
         ' The panel tab is shown and selected; initSchienen checks for this tab to keep rail
         ' selections.
-        tabRegisterkarten.showRegisterkarte(panelRegisterkarte.Name)
-        tabRegisterkarten.selectRegisterkarte(panelRegisterkarte.Name)
+        userRegisterkarten.showRegisterkarte(panelRegisterkarte.Name)
+        userRegisterkarten.selectRegisterkarte(panelRegisterkarte.Name)
     End Sub
 
 
