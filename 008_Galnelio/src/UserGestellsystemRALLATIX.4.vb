@@ -169,20 +169,20 @@ Partial Class UserGestellsystemRALLATIX
         ' but refreshGestellsystem still runs.
         If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = GestellsystemManager.RALLATIX_ZWEILAGIG Then
 
-            Me.labDachbefestigung.setText("Dachhaken")
+            Me.labBefestigungsmittel.setText("Dachhaken")
             setTextUndVisibleTrägerProfil(True, "Trägerprofil")
             Me.setVisibleGrundProfil(True)
-            Me.labGestellsystemGrundSchiene.setText("Grundprofil")
-            Me.labGrundProfilArt.setText("Grundprofil")
+            Me.labGestellsystemSchiene.setText("Grundprofil")
+            Me.labGrundprofil.setText("Grundprofil")
 
         ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = GestellsystemManager.RALLATIX_EINLAGIG Then
 
             If p_AktuelleDachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
-                Me.labDachbefestigung.setText("Pfettenbefestigung")
+                Me.labBefestigungsmittel.setText("Pfettenbefestigung")
             ElseIf p_AktuelleDachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
-                Me.labDachbefestigung.setText("Sparrenbefestigung")
+                Me.labBefestigungsmittel.setText("Sparrenbefestigung")
             Else
-                Me.labDachbefestigung.setText("Dachhaken")
+                Me.labBefestigungsmittel.setText("Dachhaken")
             End If
 
             ' In the single-layer system the base-profile controls stand for the carrier profile,
@@ -191,16 +191,16 @@ Partial Class UserGestellsystemRALLATIX
             ' An empty text key leaves the existing carrier labels as they are and only hides
             ' them.
             setTextUndVisibleTrägerProfil(False,)
-            Me.labGestellsystemGrundSchiene.setText("Trägerprofil")
-            Me.labGrundProfilArt.setText("Trägerprofil")
+            Me.labGestellsystemSchiene.setText("Trägerprofil")
+            Me.labGrundprofil.setText("Trägerprofil")
 
         ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = GestellsystemManager.RALLATIX_EINLEGE Then
 
-            Me.labDachbefestigung.setText("Dachhaken")
+            Me.labBefestigungsmittel.setText("Dachhaken")
             Me.setVisibleGrundProfil(False)
             setTextUndVisibleTrägerProfil(True, "Einlegeprofil")
-            Me.labGestellsystemGrundSchiene.setText("Grundprofil")
-            Me.labGrundProfilArt.setText("Grundprofil")
+            Me.labGestellsystemSchiene.setText("Grundprofil")
+            Me.labGrundprofil.setText("Grundprofil")
 
         End If
 
