@@ -4,6 +4,8 @@ Imports PVscout.Gestellsystem
 Partial Public Class UserGestellsystemIXRATEC
     Inherits Galnelio.UserControl
 
+    Private istAufgestaendert As Boolean
+
 #Region "Low-Level Methods"
 
     ''' <summary>

@@ -36,9 +36,9 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim anzahlBfm As Integer
 
-        ' Steuerelement_Parent must be a FrmGestellsystem, otherwise CType throws an
-        ' InvalidCastException before any list is touched.
-        projekt = CType(Me.Steuerelement_Parent, FrmGestellsystem).Projekt
+        ' Parent (the FrmGestellsystem that holds this screen) must be set before any list is
+        ' touched.
+        projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
         dachZeichnung = Me.MyDachZeichnung()
 
@@ -49,7 +49,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         schneelast_kN_pro_m2 = schnee_und_windlast.Item1
 
-        modul = CType(Me.Steuerelement_Parent, FrmGestellsystem).PVModul
+        modul = CType(Me.Parent, FrmGestellsystem).PVModul
 
         ' MyDachZeichnung must return a drawing here, because reading WindzoneModule on Nothing
         ' throws.
@@ -179,7 +179,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim anzahlBfm As Integer
 
-        projekt = CType(Me.Steuerelement_Parent, FrmGestellsystem).Projekt
+        projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
         dachZeichnung = Me.MyDachZeichnung()
 
@@ -189,7 +189,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         schneelast_kN_pro_m2 = schnee_und_windlast.Item1
 
-        modul = CType(Me.Steuerelement_Parent, FrmGestellsystem).PVModul
+        modul = CType(Me.Parent, FrmGestellsystem).PVModul
 
         windzoneModule = dachZeichnung.WindzoneModule
 
@@ -305,7 +305,7 @@ Partial Public Class UserGestellsystemAuslastung
 
     Private Sub AuslastungOhneStatikModulfeldBerechnen(abstandBFM_m As Decimal)
 
-        Dim projekt As Projekt = CType(Me.Steuerelement_Parent, FrmGestellsystem).Projekt
+        Dim projekt As Projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
         Dim dachZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = Me.MyDachZeichnung()
 
@@ -315,7 +315,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim schneelast_kN_pro_m2 As Decimal = schnee_und_windlast.Item1
 
-        Dim modul As PVModul = CType(Me.Steuerelement_Parent, FrmGestellsystem).PVModul
+        Dim modul As PVModul = CType(Me.Parent, FrmGestellsystem).PVModul
 
         Dim windzoneModule As Decimal = dachZeichnung.WindzoneModule
 
