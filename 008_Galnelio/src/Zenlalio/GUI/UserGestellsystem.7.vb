@@ -28,7 +28,7 @@ Namespace Zenlalio.GUI
             setVerfeinerungVisible(True)
             ' Clearing first ensures the item count checked below reflects only this call, not
             ' profiles left from an earlier category.
-            dropdown_verfeinerung_gk_profil.Items.Clear()
+            ComboBoxGelaendekategorieVerfeinerung.Items.Clear()
             gk_profil = String.Empty
             gk = String.Empty
             gk_nachbar = String.Empty
@@ -43,19 +43,19 @@ Namespace Zenlalio.GUI
                     Case CStr(1)
                         labelVerfeinerung.Text = ""
                         gk_profil = CStr(Galnelio.Wind.getProfilBeschreibung(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_PROFIL_1))
-                        dropdown_verfeinerung_gk_profil.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE1)
-                        dropdown_verfeinerung_gk_profil.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_1
+                        ComboBoxGelaendekategorieVerfeinerung.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE1)
+                        ComboBoxGelaendekategorieVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_1
                     Case CStr(2)
                         labelVerfeinerung.Text = ""
                         gk_profil = CStr(Galnelio.Wind.getProfilBeschreibung(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_PROFIL_2))
-                        dropdown_verfeinerung_gk_profil.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE2)
-                        dropdown_verfeinerung_gk_profil.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_2
+                        ComboBoxGelaendekategorieVerfeinerung.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE2)
+                        ComboBoxGelaendekategorieVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_2
                     Case CStr(3)
                         labelVerfeinerung.Text = ""
                         ' Category 3 adds a mixed profile but keeps no profile description.
                         gk_profil = String.Empty
-                        dropdown_verfeinerung_gk_profil.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE3)
-                        dropdown_verfeinerung_gk_profil.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_3
+                        ComboBoxGelaendekategorieVerfeinerung.Items.Add(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getMischprofilDE3)
+                        ComboBoxGelaendekategorieVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_3
                     Case Else
                         setVerfeinerungVisible(False)
                         isOK = False
@@ -67,7 +67,7 @@ Namespace Zenlalio.GUI
 
             ' An empty dropdown means no profile applies, so the neighbour category below is not
             ' worked out.
-            anzahl = dropdown_verfeinerung_gk_profil.Items.Count
+            anzahl = ComboBoxGelaendekategorieVerfeinerung.Items.Count
             If anzahl <= 0 Then
                 Return False
             End If
@@ -88,7 +88,7 @@ Namespace Zenlalio.GUI
         End Function
 
         Private Sub setVerfeinerungVisible(ByVal p_Visible As Boolean)
-            dropdown_verfeinerung_gk_profil.Visible = False
+            ComboBoxGelaendekategorieVerfeinerung.Visible = False
             labelVerfeinerung.Visible = False
         End Sub
 
