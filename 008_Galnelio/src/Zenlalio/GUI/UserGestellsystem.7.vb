@@ -182,19 +182,19 @@ Namespace Zenlalio.GUI
 
             ' Names are checked before the roof flags, so a hook that matches a name gets that
             ' image even if it is also a sheet-metal, corrugated or hanger-bolt hook.
-            If vorgang.getName = "" Then
+            If vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Jako
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Tegalit_Schiefer_Boden_Lattung
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Hoklas_Hakenplatte
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Dachblad
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Biberschwanz
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Schiefer
-            ElseIf vorgang.getName = "" Then
+            ElseIf vorgang.getBefestigungsmittelName = "" Then
                 bitmap = My.Resources.Schiefer
             ElseIf vorgang.isBlechdach Then
                 bitmap = My.Resources.Blecheindeckung
