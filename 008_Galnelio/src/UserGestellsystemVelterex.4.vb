@@ -13,7 +13,7 @@ Partial Public Class UserGestellsystemVelterex
     End Sub
 
     Private Sub showLogin()
-        Me.ucLogin.BringToFront()
+        Me.p_Login.BringToFront()
     End Sub
 
     ''' <summary>
@@ -185,12 +185,12 @@ Partial Public Class UserGestellsystemVelterex
     ''' only offered with Metasole.
     ''' </summary>
     Private Sub initKreuzschienensystem(ByVal p_Metasole As Boolean)
-        Me.ucMontageart.Items.Clear()
-        Me.ucMontageart.Items.Add(getText(Me.c_KEY_GESTELLSYSTEMTYP_KEIN_KREUZVERBUND))
+        Me.comboKreuzschienensystem.Items.Clear()
+        Me.comboKreuzschienensystem.Items.Add(getText(Me.c_KEY_GESTELLSYSTEMTYP_KEIN_KREUZVERBUND))
         If p_Metasole Then
-            Me.ucMontageart.Items.Add(getText(Me.c_KEY_GESTELLSYSTEMTYP_KREUZVERBUND))
+            Me.comboKreuzschienensystem.Items.Add(getText(Me.c_KEY_GESTELLSYSTEMTYP_KREUZVERBUND))
         End If
-        Me.ucMontageart.SelectedIndex = 0
+        Me.comboKreuzschienensystem.SelectedIndex = 0
     End Sub
 #End Region
 
