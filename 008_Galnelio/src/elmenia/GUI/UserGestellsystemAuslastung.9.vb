@@ -40,7 +40,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' touched.
         projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
-        dachZeichnung = Me.MyDachZeichnung()
+        dachZeichnung = ModPVscout.getAktuellesDach()
 
         ' Item1 of the tuple holds the snow load and Item2 the wind load, both in kN per m2.
         schnee_und_windlast = getSchneeLastAmBodenUndWindlast_kN_pro_m2(projekt, dachZeichnung)
@@ -51,7 +51,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         modul = CType(Me.Parent, FrmGestellsystem).PVModul
 
-        ' MyDachZeichnung must return a drawing here, because reading WindzoneModule on Nothing
+        ' getAktuellesDach must return a drawing here, because reading WindzoneModule on Nothing
         ' throws.
         windzoneModule = dachZeichnung.WindzoneModule
 
@@ -181,7 +181,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
-        dachZeichnung = Me.MyDachZeichnung()
+        dachZeichnung = ModPVscout.getAktuellesDach()
 
         schnee_und_windlast = getSchneeLastAmBodenUndWindlast_kN_pro_m2(projekt, dachZeichnung)
 
@@ -307,7 +307,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim projekt As Projekt = CType(Me.Parent, FrmGestellsystem).Projekt
 
-        Dim dachZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = Me.MyDachZeichnung()
+        Dim dachZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
 
         Dim schnee_und_windlast As Tuple(Of Decimal, Decimal) = getSchneeLastAmBodenUndWindlast_kN_pro_m2(projekt, dachZeichnung)
 
