@@ -5,6 +5,8 @@ Partial Public Class UserGestellsystemLanvotra
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
 
+    Private changeFlag As Boolean
+
 #Region "Funktionen GUI"
 
     Private Sub comboModulKlemmen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -25,17 +25,17 @@ Partial Public Class UserGestellsystemObrotor
         ElseIf CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST Then
             dblReihenteilungMin = 2310
             dblReihenteilungMax = 2510
-            dblModulbreite = CType(frmParent, FrmGestellsystem).PVModul.Breite
+            dblModulbreite = CType(Me.Parent, FrmGestellsystem).PVModul.Breite
 
             ' Widths outside these cases keep the maximum of 2510. A fractional width between 952
             ' and 953, or between 1008 and 1009, also matches no case.
             Select Case dblModulbreite
                 Case 849 To 952
-                    dblReihenteilungMax = 605 / (2 * CType(frmParent, FrmGestellsystem).PVModul.Breite)
+                    dblReihenteilungMax = 605 / (2 * CType(Me.Parent, FrmGestellsystem).PVModul.Breite)
                 Case 953 To 1008
                     dblReihenteilungMax = 2510
                 Case 1009 To 1100
-                    dblReihenteilungMax = 282 / (2 * CType(frmParent, FrmGestellsystem).PVModul.Breite)
+                    dblReihenteilungMax = 282 / (2 * CType(Me.Parent, FrmGestellsystem).PVModul.Breite)
             End Select
 
             ' Begrenzt das Feld
