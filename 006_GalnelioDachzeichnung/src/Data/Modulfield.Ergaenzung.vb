@@ -15,6 +15,10 @@ Partial Class Modulfield
 
     Public Property Modultyp As Object
 
+    ''' <summary>The module columns (from the left) and rows (from the top) of a grid field, as UserDachZeichnung stores them for the bill of materials.</summary>
+    Public Property ReihenProSpalte As List(Of KeyValuePair(Of Double, List(Of ModulSpalte)))
+    Public Property SpaltenProReihe As List(Of KeyValuePair(Of Double, List(Of ModulReihe)))
+
     ' The field's values under the names the drawing reads; they are the field's own properties.
 
     Public ReadOnly Property GetBreite_m As Single

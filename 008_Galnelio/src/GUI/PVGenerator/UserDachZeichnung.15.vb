@@ -27,16 +27,16 @@ Partial Public Class UserDachZeichnung
         Dim anzahlSparren As Integer
         Dim sparrenpunkt As RafterPoint
 
-        Dim modulfeld1 As Modulfield
+        Dim modulfeld1 As Galnelio.Dachzeichnung.Data.Modulfield
         Dim modulspalten As StatischesModulfeldAluGrid
 
-        Dim modulfeld2 As Modulfield
+        Dim modulfeld2 As Galnelio.Dachzeichnung.Data.Modulfield
         Dim modulspaltenPlus As StatischesModulfeldAluGridPlus
 
-        Dim modulfeld3 As Modulfield
+        Dim modulfeld3 As Galnelio.Dachzeichnung.Data.Modulfield
         Dim modulspalten100 As StatischesModulfeldAluGrid100
 
-        Dim modulfeld4 As Modulfield
+        Dim modulfeld4 As Galnelio.Dachzeichnung.Data.Modulfield
         Dim modulspalten100Plus As StatischesModulfeldAluGrid100Plus
 
         '--------------------------------------------------------------------------------- Schienen:
@@ -95,7 +95,7 @@ Partial Public Class UserDachZeichnung
             ' For Each converts every element to the loop variable's type. An element of another
             ' field type throws InvalidCastException.
             For Each modulspalten In Me.StatikModulfelder
-                modulfeld1 = New Modulfield
+                modulfeld1 = New Galnelio.Dachzeichnung.Data.Modulfield
                 modulfeld1.ReihenProSpalte = modulspalten.ModulSpaltenVonLinks.ToList()
                 modulfeld1.SpaltenProReihe = modulspalten.ModulReihenVonOben.ToList()
                 DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Add(modulfeld1)
@@ -107,7 +107,7 @@ Partial Public Class UserDachZeichnung
         If TypeOf Me.Roof1.RoofData.Gestellsystem Is AluGridPlus Then
             DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Clear()
             For Each modulspaltenPlus In Me.StatikModulfelder
-                modulfeld2 = New Modulfield
+                modulfeld2 = New Galnelio.Dachzeichnung.Data.Modulfield
                 modulfeld2.ReihenProSpalte = modulspaltenPlus.ModulSpaltenVonLinks.ToList()
                 modulfeld2.SpaltenProReihe = modulspaltenPlus.ModulReihenVonOben.ToList()
                 DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Add(modulfeld2)
@@ -119,7 +119,7 @@ Partial Public Class UserDachZeichnung
         If TypeOf Me.Roof1.RoofData.Gestellsystem Is AluGrid100 AndAlso Not TypeOf Me.Roof1.RoofData.Gestellsystem Is AluGrid100Plus Then
             DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Clear()
             For Each modulspalten100 In Me.StatikModulfelder
-                modulfeld3 = New Modulfield
+                modulfeld3 = New Galnelio.Dachzeichnung.Data.Modulfield
                 modulfeld3.ReihenProSpalte = modulspalten100.ModulSpaltenVonLinks.ToList()
                 modulfeld3.SpaltenProReihe = modulspalten100.ModulReihenVonOben.ToList()
                 DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Add(modulfeld3)
@@ -131,7 +131,7 @@ Partial Public Class UserDachZeichnung
         If TypeOf Me.Roof1.RoofData.Gestellsystem Is AluGrid100Plus Then
             DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Clear()
             For Each modulspalten100Plus In Me.StatikModulfelder
-                modulfeld4 = New Modulfield
+                modulfeld4 = New Galnelio.Dachzeichnung.Data.Modulfield
                 modulfeld4.ReihenProSpalte = modulspalten100Plus.ModulSpaltenVonLinks.ToList()
                 modulfeld4.SpaltenProReihe = modulspalten100Plus.ModulReihenVonOben.ToList()
                 DirectCast(Me.Roof1.RoofData, DatenDachzeichnung).ModulfeldInfoAluGrid.Add(modulfeld4)
