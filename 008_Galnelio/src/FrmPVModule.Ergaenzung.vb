@@ -1,5 +1,12 @@
 Partial Public Class FrmPVModule
 
+    ''' <summary>Schaltet den Kopieren-Knopf (buCopy) ein oder aus.</summary>
+    Private WriteOnly Property enableBuCopy As Boolean
+        Set(ByVal value As Boolean)
+            buCopy.Enabled = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Die eingegebenen Temperaturkoeffizienten (Strom: Isc, Impp; Spannung: Uoc, Umpp) als Zahl;
     ''' ein leeres oder nicht lesbares Feld gilt als 0.

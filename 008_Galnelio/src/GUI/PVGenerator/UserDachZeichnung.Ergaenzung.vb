@@ -43,5 +43,18 @@ Partial Class UserDachZeichnung
         Return Global.ModPVscout.getText(p_TextKey)
     End Function
 
+    ''' <summary>
+    ''' Die Abstaende zwischen je zwei aufeinanderfolgenden (aufsteigend sortierten) Positionen,
+    ''' z. B. 0, 80, 200 geben 80, 120; weniger als zwei Positionen geben keine Spannweite (0).
+    ''' </summary>
+    Private Shared Function Abstaende(ByVal p_Positionen As List(Of Double)) As List(Of Double)
+        Dim ergebnis As New List(Of Double)
+        For i As Integer = 1 To p_Positionen.Count - 1
+            ergebnis.Add(p_Positionen(i) - p_Positionen(i - 1))
+        Next
+        If ergebnis.Count = 0 Then ergebnis.Add(0.0)
+        Return ergebnis
+    End Function
+
 End Class
 End Namespace
