@@ -25,6 +25,7 @@ Partial Public Class FrmKundendaten
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        initSteuerelemente()
 
         m_toString = p_toString
 
