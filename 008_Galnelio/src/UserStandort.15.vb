@@ -15,14 +15,14 @@ Partial Public Class UserStandort
     ''' </summary>
     Private Sub init_SZ_WZ_ES()
         'Combo Schneelastzone
-        Me.comboBoxSchneelastzone.Items.Clear()
+        Me.comboSchneelastzone.Items.Clear()
         For Each S In Galnelio.Standort.Typ.Schneelastzone.Values
-            Me.comboBoxSchneelastzone.Items.Add(S)
+            Me.comboSchneelastzone.Items.Add(S)
         Next
         'Combo Windlastzone
-        Me.comboBoxWindlastzone.Items.Clear()
+        Me.comboWindlastzone.Items.Clear()
         For Each W In Galnelio.Standort.Typ.Windlastzone.Values
-            Me.comboBoxWindlastzone.Items.Add(W)
+            Me.comboWindlastzone.Items.Add(W)
         Next
         ' This runs only after both zone lists are filled.
         Me.init_ES()

@@ -52,6 +52,22 @@ Partial Class UserStandort
     Friend WithEvents LBL_KM_Kueste As New Galnelio.Controls.LabelLanguage()
     Friend WithEvents chkUZKueste As New Galnelio.Controls.CheckBoxLanguage()
     Friend WithEvents cbx_manuelleLasteingabe As New Galnelio.Controls.CheckBoxLanguage()
+    Friend WithEvents txtWindzone As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents txtSchneezone As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents txtHoehe As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents numericRoughnessHeight As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents numericHeightAboveGround As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents numericZ0 As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents lblWindzone As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents lblSchneezone As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents lblGelaendekategorie As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents lblWindzoneInfo As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents lblSchneezoneInfo As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents labelGelaendekategorieTip As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents labelInfoZ0 As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents labelInfoSpalte As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents labelInfoHoehe As New Galnelio.Controls.LabelLanguage()
+    Friend WithEvents labelInfoFreibord As New Galnelio.Controls.LabelLanguage()
 
     ''' <summary>Die Standortauswahl der Maske (UserStandortAuswahl1).</summary>
     Private ReadOnly Property ctrl_StandortAuswahl As Galnelio.Controls.UserStandortAuswahl
