@@ -8,7 +8,7 @@ Partial Public Class UserVerbrauch
     Inherits Galnelio.UserControl
 
     ''' <summary>
-    ''' Index of the profile selected in cbbProfil, or -1 when the list is empty.
+    ''' Index of the profile selected in comboLastprofile, or -1 when the list is empty.
     ''' </summary>
     Private _lastSelectedLastgangProfil As Integer
 
@@ -86,41 +86,41 @@ MARK_ENDOF_FOR:
         Dim defProf As Lastprofil.Lastprofil_Datasets
         Dim defProfLine As Lastprofil.Lastprofil_Data
 
-        Me.cbbProfil.Items.Clear()
+        Me.comboLastprofile.Items.Clear()
 
         defProf = ModPVscout.g_projekt.Lastprofil_Data
         For Each defProfLine In defProf.Lastprofil_Data
-            Me.cbbProfil.Items.Add(defProfLine.tech_name)
+            Me.comboLastprofile.Items.Add(defProfLine.tech_name)
         Next
 
         ' The match uses the list's equality comparison against the stored tech_name entries. When
         ' there is no match, the first entry is used instead.
-        lpIndex = Me.cbbProfil.Items.IndexOf(Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Verschieden)
+        lpIndex = Me.comboLastprofile.Items.IndexOf(Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Verschieden)
 
         ' An empty profile list leaves SelectedIndex at -1, so the stored last selection becomes
         ' -1.
-        If Me.cbbProfil.Items.Count > 0 Then
+        If Me.comboLastprofile.Items.Count > 0 Then
             If lpIndex <> -1 Then
-                Me.cbbProfil.SelectedIndex = lpIndex
+                Me.comboLastprofile.SelectedIndex = lpIndex
             Else
-                Me.cbbProfil.SelectedIndex = 0
+                Me.comboLastprofile.SelectedIndex = 0
             End If
         End If
 
-        Me._lastSelectedLastgangProfil = Me.cbbProfil.SelectedIndex
+        Me._lastSelectedLastgangProfil = Me.comboLastprofile.SelectedIndex
 
     End Sub
 
     Private Sub initLastgangTypen()
-        Me.cbbLastgangTyp.Items.Clear()
-        Me.cbbLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Typisch.ToString()))
-        Me.cbbLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Gemessen.ToString()))
+        Me.comboLastgangTyp.Items.Clear()
+        Me.comboLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Typisch.ToString()))
+        Me.comboLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Gemessen.ToString()))
         ' The third curve type is offered only in the full version, so item indices depend on the
         ' edition. Look items up by name, not by position.
         If ModPVscout.IstVollversion() Then
-            Me.cbbLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Individuell.ToString()))
+            Me.comboLastgangTyp.Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(ModAllgemein.LastgangTyp.Individuell.ToString()))
         End If
-        Me.cbbLastgangTyp.SelectedIndex = Me.getLastgangTypIndex(ModAllgemein.LastgangTyp.Typisch.ToString())
+        Me.comboLastgangTyp.SelectedIndex = Me.getLastgangTypIndex(ModAllgemein.LastgangTyp.Typisch.ToString())
     End Sub
 
 
