@@ -139,27 +139,27 @@ Partial Public Class UserVerbrauch
 #Region "Initialisation"
     Private Sub initVorlagenJahre()
 
-        dtpVorlagenJahre.Clear()
-        dtpVorlagenJahre.Items.Add("2010")
-        dtpVorlagenJahre.Items.Add("2011")
-        dtpVorlagenJahre.Items.Add("2012")
-        dtpVorlagenJahre.Items.Add("")
-        dtpVorlagenJahre.Items.Add("")
-        dtpVorlagenJahre.SelectedIndex = dtpVorlagenJahre.Items.Count - 1
+        comboVorlageJahr.Clear()
+        comboVorlageJahr.Items.Add("2010")
+        comboVorlageJahr.Items.Add("2011")
+        comboVorlageJahr.Items.Add("2012")
+        comboVorlageJahr.Items.Add("")
+        comboVorlageJahr.Items.Add("")
+        comboVorlageJahr.SelectedIndex = comboVorlageJahr.Items.Count - 1
 
     End Sub
     Private Sub initDatenJahre()
 
-        dtpDatenJahre.Clear()
+        comboLastgangJahr.Clear()
 
         ' Adds one entry per dataset in the order returned, so duplicate years stay in the list.
         For Each il As Lastprofil_Datasets In ModPVscout.getLastgaengeDatabase()
-            dtpDatenJahre.Items.Add(il.Jahr)
+            comboLastgangJahr.Items.Add(il.Jahr)
         Next
 
         ' Selects the last added year, and only when the database returned at least one dataset.
-        If dtpDatenJahre.Items.Count > 0 Then
-            dtpDatenJahre.SelectedIndex = dtpDatenJahre.Items.Count - 1
+        If comboLastgangJahr.Items.Count > 0 Then
+            comboLastgangJahr.SelectedIndex = comboLastgangJahr.Items.Count - 1
         End If
     End Sub
     Private Sub init()
