@@ -129,15 +129,15 @@ Partial Public Class UserVerbrauch
     ''' <remarks></remarks>
     Private Sub rdbEigenverbrauchsquote_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If rdbEigenverbrauchsquote.Checked Then
-            txtEigenverbrauchsquote.Enabled = True
+            numEigenverbrauchsquote.Enabled = True
             txtEigenverbrauch.Enabled = False
             ' Only one of ratio or absolute value is editable, and the other is reset to 0, so
             ' both never hold a value at once.
             txtEigenverbrauch.Value = 0
         Else
-            txtEigenverbrauchsquote.Enabled = False
+            numEigenverbrauchsquote.Enabled = False
             txtEigenverbrauch.Enabled = True
-            txtEigenverbrauchsquote.Value = 0
+            numEigenverbrauchsquote.Value = 0
         End If
     End Sub
 
