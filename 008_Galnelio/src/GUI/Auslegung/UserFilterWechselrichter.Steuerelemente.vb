@@ -244,5 +244,110 @@ Partial Public Class UserFilterWechselrichter
         End Get
     End Property
 
+    ' Namen, unter denen schreibeFilterWechselrichterAufGUI (Teil 7) die Felder des Designers führt:
+    ' DC-/AC-Nennleistung mit Kästchen, Hersteller, Technologie, AC-Phasen, Einspeiseregelung, cos phi, Datenbank, DC-Optimierer.
+
+    Private ReadOnly Property m_MinDCLeistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbDCNennLeistungVon
+        End Get
+    End Property
+
+    Private ReadOnly Property m_MaxDCLeistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbDCNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property m_MinACLeistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbACNennLeistungVon
+        End Get
+    End Property
+
+    Private ReadOnly Property m_MaxACLeistung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbACNennLeistungBis
+        End Get
+    End Property
+
+    Private ReadOnly Property m_DCLeistungAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbDCNennLeistung
+        End Get
+    End Property
+
+    Private ReadOnly Property m_ACLeistungAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbACNennLeistung
+        End Get
+    End Property
+
+    Private ReadOnly Property m_HerstellerAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbHerstellerWr
+        End Get
+    End Property
+
+    Private ReadOnly Property m_TechnologieWechselrichter As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboTechnologie
+        End Get
+    End Property
+
+    Private ReadOnly Property m_TechnologieAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbTechnologie
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Einphasig As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboAnzahlACPhasen
+        End Get
+    End Property
+
+    Private ReadOnly Property m_EinphasigAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbAnzahlACPhasen
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Einspeiseregelung As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboEinspeiseregelung
+        End Get
+    End Property
+
+    Private ReadOnly Property m_EinspeiseregelungAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbEinspeiseregelung
+        End Get
+    End Property
+
+    Private ReadOnly Property m_CosPhiGleichzeitigkeit As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tbCosPhi
+        End Get
+    End Property
+
+    Private ReadOnly Property m_CosPhiAktiv As System.Windows.Forms.CheckBox
+        Get
+            Return cbCosPhi
+        End Get
+    End Property
+
+    Private ReadOnly Property m_Datenbank As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboDatenbank
+        End Get
+    End Property
+
+    Private ReadOnly Property m_DCOptimierer As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboDCOptimizer
+        End Get
+    End Property
+
 End Class
 End Namespace
