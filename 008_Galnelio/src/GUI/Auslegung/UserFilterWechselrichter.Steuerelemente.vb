@@ -349,5 +349,25 @@ Partial Public Class UserFilterWechselrichter
         End Get
     End Property
 
+    ' Wechselrichter mit Akku (Teil 11), Kästchen der Akkukompatibilität (Teil 9) und die Herstellerliste (Teil 7).
+
+    Private ReadOnly Property cboWrMitAkku As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboWrMitAkku
+        End Get
+    End Property
+
+    Private ReadOnly Property cbAkkukompabilitaet As System.Windows.Forms.CheckBox
+        Get
+            Return cbAkkukompatibel
+        End Get
+    End Property
+
+    Private ReadOnly Property ListViewFormatTupleTechnologieWandlerEnthalten As Galnelio.Controls.ListView
+        Get
+            Return lvHersteller
+        End Get
+    End Property
+
 End Class
 End Namespace
