@@ -15,5 +15,32 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ' Teile 5, 6, 7 und 9 nennen die MPP-Tracker-Liste rtlvMppTracker, die Verschaltungsliste ListView_Verschaltung
+    ' und lvNachverschaltung und das Feld der Leerlaufspannung AdressLabelLeerlaufspannung.
+
+    Private ReadOnly Property rtlvMppTracker As Galnelio.Controls.ListView
+        Get
+            Return lvMppTracker
+        End Get
+    End Property
+
+    Private ReadOnly Property ListView_Verschaltung As Galnelio.Controls.ListView
+        Get
+            Return lvVerschaltung
+        End Get
+    End Property
+
+    Private ReadOnly Property lvNachverschaltung As Galnelio.Controls.ListView
+        Get
+            Return lvVerschaltung
+        End Get
+    End Property
+
+    Private ReadOnly Property AdressLabelLeerlaufspannung As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblMppInfoLeerlaufspannung
+        End Get
+    End Property
+
 End Class
 End Namespace
