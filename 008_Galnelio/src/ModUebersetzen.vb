@@ -7,4 +7,11 @@ Module ModUebersetzen
         Return PVscout.Sprache.Sprache.getText(p_TextKey)
     End Function
 
+    ''' <summary>
+    ''' Derselbe Schlüssel-Übersetzer unter dem Namen, den die Auslegungs- und Generator-Seiten rufen.
+    ''' </summary>
+    Public Function Uebersetze(ByVal p_TextKey As String) As String
+        Return Uebersetzen(p_TextKey)
+    End Function
+
 End Module
