@@ -369,5 +369,25 @@ Partial Public Class UserFilterWechselrichter
         End Get
     End Property
 
+    ' Teil 9 nennt die Auswahl der gespeicherten Filter cbGespeicherteFilter und ihr Kästchen cbFilterVorhanden; Teil 11 die Beschriftung zu comboWrMitAkku lblWrMitAkku.
+
+    Private ReadOnly Property cbGespeicherteFilter As Galnelio.Controls.ComboBoxLanguage
+        Get
+            Return comboFilterWaehlen
+        End Get
+    End Property
+
+    Private ReadOnly Property cbFilterVorhanden As System.Windows.Forms.CheckBox
+        Get
+            Return cbVorhandenenFilterVerwenden
+        End Get
+    End Property
+
+    Private ReadOnly Property lblWrMitAkku As Galnelio.Controls.LabelLanguage
+        Get
+            Return labWrMitAkku
+        End Get
+    End Property
+
 End Class
 End Namespace
