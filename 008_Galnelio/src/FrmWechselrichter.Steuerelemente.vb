@@ -126,4 +126,30 @@ Partial Public Class FrmWechselrichter
         End Get
     End Property
 
+    ' FrmWechselrichter.7 zählt die MPP-Tracker ab 1 (TextBoxAnschlussklemmenMpp1 bis 3), der Designer ab 0.
+
+    Private ReadOnly Property TextBoxMppTracker As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tb_AnzahlMppTracker
+        End Get
+    End Property
+
+    Private ReadOnly Property TextBoxAnschlussklemmenMpp1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tb_AnzahlAnschlussklemmen0
+        End Get
+    End Property
+
+    Private ReadOnly Property TextBoxAnschlussklemmenMpp2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tb_AnzahlAnschlussklemmen1
+        End Get
+    End Property
+
+    Private ReadOnly Property TextBoxAnschlussklemmenMpp3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return tb_AnzahlAnschlussklemmen2
+        End Get
+    End Property
+
 End Class
