@@ -42,5 +42,19 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ' Teil 7 füllt die Zeilen je MPP-Tracker in ListViewErgebnis; Teil 8 setzt die Wechselrichter-Auswahl je Verschaltung in LV.
+
+    Private ReadOnly Property ListViewErgebnis As Galnelio.Controls.ListView
+        Get
+            Return lvMppTracker
+        End Get
+    End Property
+
+    Private ReadOnly Property LV As Galnelio.Controls.ListView
+        Get
+            Return lvVerschaltung
+        End Get
+    End Property
+
 End Class
 End Namespace
