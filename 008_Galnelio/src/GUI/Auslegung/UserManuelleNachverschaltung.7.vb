@@ -61,10 +61,10 @@ Partial Public Class UserManuelleNachverschaltung
         lo_LVSpannung = Nothing
 
         'prüfen ob Verschaltung existiert 
-        If p_Verschaltung IsNot Nothing AndAlso p_Verschaltung.Strings.AnzahlMPPStrings.Length > p_Index AndAlso p_Verschaltung.WR IsNot Nothing OrElse CType(p_Verschaltung.WR, siElektrik.IWechselrichter).ListMPPTracker IsNot Nothing Then
+        If p_Verschaltung IsNot Nothing AndAlso p_Verschaltung.Strings.AnzahlMPPStrings.Length > p_Index AndAlso p_Verschaltung.Wechselrichter IsNot Nothing OrElse CType(p_Verschaltung.Wechselrichter, siElektrik.IWechselrichter).ListMPPTracker IsNot Nothing Then
             ' One pass per MPP tracker of the inverter. The loop index is also the row in
             ' ListViewErgebnis and the suffix of the label names.
-            For Spalte = 0 To CType(p_Verschaltung.WR, siElektrik.IWechselrichter).ListMPPTracker.Count - 1
+            For Spalte = 0 To CType(p_Verschaltung.Wechselrichter, siElektrik.IWechselrichter).ListMPPTracker.Count - 1
                 ' Decimal.MinValue means "no extra value". The row labels below append an extra
                 ' value only when it differs from this. The values are reset for each tracker so
                 ' one tracker's value cannot appear in another tracker's row.
@@ -76,14 +76,14 @@ Partial Public Class UserManuelleNachverschaltung
                 labelLVSpannungWert = Decimal.MinValue
 
                 '   prüfen ob MPP-Tracker vorhanden ist 
-                If CType(p_Verschaltung.WR, PVscout.Artikel.Wechselrichter).IstModulWechselrichter AndAlso p_Verschaltung.MppTrackerString(Spalte) IsNot Nothing Then
+                If CType(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).IstModulWechselrichter AndAlso p_Verschaltung.MppTrackerString(Spalte) IsNot Nothing Then
                     ' Modules allowed on this tracker = the smaller of the article's maximum count
                     ' and ceiling(maximum current / string current). Example: 16 / 5 = 3.2,
                     ' rounded up to 4; with a maximum count of 6 the limit is 4.
                     li_MaxAnzahlPruefungenMppTracker = 0
                     ' Three-phase inverters use the three-phase article limits. Any other phase
                     ' count uses the single-phase limits.
-                    If p_Verschaltung.WR.AnzahlPhasen = 3 Then
+                    If p_Verschaltung.Wechselrichter.AnzahlPhasen = 3 Then
                         li_AnzahlMax = CInt(Math.Ceiling(CDec(p_Verschaltung.Modul.Artikel.MaxStromDreiphasig) / p_Verschaltung.MppTrackerString(Spalte).Strom))
                         li_MaxAnzahlPruefungenMppTracker = Math.Min(p_Verschaltung.Modul.Artikel.MaxAnzahlDreiphasig, li_AnzahlMax)
                     Else
@@ -99,15 +99,15 @@ Partial Public Class UserManuelleNachverschaltung
                     End If
 
                     ' Mppstrom ermitteln 
-                    labelMppStromWert = ModPVscout.getMppStromStatus(p_Verschaltung, Spalte, p_TemperaturMinUmpp, labelMppTrackerStromMinWert).Item1 * ModPVscout.getMppSpannungMitStatus(p_Verschaltung, Spalte, p_TemperaturMinUmpp, labelMppTrackerStromMinWert).Item1 / p_Verschaltung.WR.Nennspannung
+                    labelMppStromWert = ModPVscout.getMppStromStatus(p_Verschaltung, Spalte, p_TemperaturMinUmpp, labelMppTrackerStromMinWert).Item1 * ModPVscout.getMppSpannungMitStatus(p_Verschaltung, Spalte, p_TemperaturMinUmpp, labelMppTrackerStromMinWert).Item1 / p_Verschaltung.Wechselrichter.Nennspannung
                     ' In this branch the current is never flagged.
                     lo_MppStromStatus = True
 
                     ' For module inverters the open-circuit field shows 1 and both MPP voltage
                     ' fields show the nominal voltage. All three carry the operating status.
                     lo_Leerlaufspannung = New Tuple(Of Decimal, Boolean)(Decimal.One, lo_BetriebStatus)
-                    lo_MppSpannungsbereichStatusUmpp = New Tuple(Of Decimal, Boolean)(p_Verschaltung.WR.Nennspannung, lo_BetriebStatus)
-                    lo_Mpp = New Tuple(Of Decimal, Boolean)(p_Verschaltung.WR.Nennspannung, lo_BetriebStatus)
+                    lo_MppSpannungsbereichStatusUmpp = New Tuple(Of Decimal, Boolean)(p_Verschaltung.Wechselrichter.Nennspannung, lo_BetriebStatus)
+                    lo_Mpp = New Tuple(Of Decimal, Boolean)(p_Verschaltung.Wechselrichter.Nennspannung, lo_BetriebStatus)
                     lo_MppStrom = New Tuple(Of Decimal, Boolean)(labelMppStromWert, lo_MppStromStatus)
                 Else
                     ' Open-circuit voltage uses the Uoc minimum temperature. The MPP range uses
@@ -189,7 +189,7 @@ Partial Public Class UserManuelleNachverschaltung
                 ' The minimum check runs only when the inverter requests either Umpp check. True
                 ' checks the maximum-temperature case and colours that field. False checks the
                 ' range field. Both can show the same message.
-                If CType(p_Verschaltung.WR, PVscout.Artikel.Wechselrichter).PruefeUmppMin OrElse CType(p_Verschaltung.WR, PVscout.Artikel.Wechselrichter).PruefeUmppMinFehler Then
+                If CType(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).PruefeUmppMin OrElse CType(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).PruefeUmppMinFehler Then
                     If p_Verschaltung.IstUmppMinUnterschritten(True, Spalte) Then
                         ZeigeMeldung(msg_SolarMaxUmppMin)
                         ' This must stay after the colour reset above and before the row labels
