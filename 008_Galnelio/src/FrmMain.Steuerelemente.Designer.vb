@@ -79,4 +79,22 @@ Partial Public Class FrmMain
     Friend WithEvents WizardBack As New Galnelio.Controls.ButtonLanguage
     Friend WithEvents ucRoofPointPosition As Galnelio.Controls.PVObjektPosition
 
+    ' Die Bereiche, die initializitions (FrmMain.11) anordnet.
+    Friend WithEvents pnlMainContainer As New Galnelio.Controls.Panel
+    Friend WithEvents pnlMain_Mainmenu As New Galnelio.Controls.Panel
+    Friend WithEvents pnlMainMenu As New Galnelio.Controls.Panel
+    Friend WithEvents pnlUpperRight As New Galnelio.Controls.Panel
+    Friend WithEvents picOben As New System.Windows.Forms.PictureBox
+    Friend WithEvents picUnten As New System.Windows.Forms.PictureBox
+    Friend WithEvents PnlMain2 As New Galnelio.Controls.Panel
+    Friend WithEvents pnlAllgemein As New Galnelio.Controls.Panel
+    Friend WithEvents PnlLinks As New Galnelio.Controls.Panel
+    Friend WithEvents LinienPanelGeneralTool As New Galnelio.Controls.Panel
+    Friend WithEvents LinienPanelSpezialTool As New Galnelio.Controls.Panel
+    Friend WithEvents lblFirmenInfos As New Galnelio.Controls.Label
+    Friend WithEvents tabMain As New System.Windows.Forms.TabControl
+    Friend WithEvents tabModul As New System.Windows.Forms.TabControl
+    Friend WithEvents spnMain As New System.Windows.Forms.SplitContainer
+    Friend WithEvents PanelDxfR As New Galnelio.Controls.Panel
+
 End Class
