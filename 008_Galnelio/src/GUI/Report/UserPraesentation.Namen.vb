@@ -23,6 +23,19 @@ Namespace GUI.Report
             Me.doEventDruckAuswahlChangedSetNumeric(p_numeric, p_Enable)
         End Sub
 
+        ''' <summary>Die Namen, unter denen die Dachzeichnungs-Seiten (.8) dieselben Routinen rufen wie die übrigen (.7).</summary>
+        Private Sub setzeDrucken(ByVal p_seite As UserPraesentation, ByVal p_cb As CheckBoxLanguage, ByVal p_was As DruckAuswahl.enumWasIstZuDrucken)
+            Me.setIsDruckAuswahlChange(p_seite, p_cb, p_was)
+        End Sub
+
+        Private Sub setzeNumericUpDownEnabled(ByVal p_numeric As Galnelio.Controls.NumericUpDown, ByVal p_Enable As Boolean)
+            Me.setAnzahlEnabled(p_numeric, p_Enable)
+        End Sub
+
+        Private Sub setzeAnzahlSeiten(ByVal p_was As DruckAuswahl.enumWasIstZuDrucken, ByVal p_anzahl As Decimal)
+            Me.setAnzahlenMultipage(p_was, p_anzahl)
+        End Sub
+
         ''' <summary>Die Beschriftung einer Ausdruckseite übernimmt den Text ihres Auswahlkästchens.</summary>
         Private Sub uebernehmeText(ByVal p_label As LabelLanguage, ByVal p_text As String)
             p_label.Text = p_text
