@@ -97,4 +97,24 @@ Partial Public Class FrmMain
     Friend WithEvents spnMain As New System.Windows.Forms.SplitContainer
     Friend WithEvents PanelDxfR As New Galnelio.Controls.Panel
 
+    ' Die Menüleiste und ihre Einträge, die prepareMenueBar (FrmMain.16) einrichtet.
+    Friend WithEvents MenuStripMain As New Galnelio.Controls.MenuStrip
+    Friend WithEvents mnuDatei As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuBearbeiten As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuAnsicht As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuProjekt As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuBerechnung As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuHilfe As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuExtras As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuOptionen As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuEinstellungen As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuAdministration As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuDatenbank As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuSynchronisation As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuWetterdaten As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuInfo As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuImport As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuExport As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuSeparatorExtras As New System.Windows.Forms.ToolStripSeparator
+
 End Class
