@@ -36,6 +36,19 @@ Namespace GUI.Report
             Me.setAnzahlenMultipage(p_was, p_anzahl)
         End Sub
 
+        ''' <summary>Die Namen, unter denen die Wirtschaftlichkeits-Seiten (.9) dieselben Routinen rufen.</summary>
+        Private Sub setDruckAuswahl(ByVal p_sender As Object, ByVal p_was As DruckAuswahl.enumWasIstZuDrucken)
+            Me.doEventDruckAuswahlChanged(DirectCast(p_sender, CheckBoxLanguage), p_was)
+        End Sub
+
+        Private Sub setNumericEnabled(ByVal p_numeric As Galnelio.Controls.NumericUpDown, ByVal p_Enable As Boolean)
+            Me.setAnzahlEnabled(p_numeric, p_Enable)
+        End Sub
+
+        Private Sub setDruckAnzahl(ByVal p_was As DruckAuswahl.enumWasIstZuDrucken, ByVal p_anzahl As Decimal)
+            Me.setAnzahlenMultipage(p_was, p_anzahl)
+        End Sub
+
         ''' <summary>Die Beschriftung einer Ausdruckseite übernimmt den Text ihres Auswahlkästchens.</summary>
         Private Sub uebernehmeText(ByVal p_label As LabelLanguage, ByVal p_text As String)
             p_label.Text = p_text
