@@ -17,6 +17,16 @@ Namespace Galnelio.Controls
         End Property
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property LanguageTag As String
+            Get
+                Return Me.TextKey
+            End Get
+            Set(ByVal value As String)
+                Me.TextKey = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property TextDefault As String
 
         <System.ComponentModel.Browsable(False)> _

@@ -29,6 +29,16 @@ Namespace Galnelio.Controls
         End Property
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property LanguageTag As String
+            Get
+                Return Me.TextKey
+            End Get
+            Set(ByVal value As String)
+                Me.TextKey = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property LanguageKey As String
             Get
                 Return Me.TextKey
