@@ -78,6 +78,30 @@ Partial Class FrmInternetUpdate
         End Get
     End Property
 
+    Private ReadOnly Property ProgressBarProgramm As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarProgrammUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property ProgressBarStandort As System.Windows.Forms.ProgressBar
+        Get
+            Return Me.proBarStandorteUpdate
+        End Get
+    End Property
+
+    Private ReadOnly Property lblProgressProgramm As Galnelio.Controls.Label
+        Get
+            Return Me.labProgrammUpdateWert
+        End Get
+    End Property
+
+    Private ReadOnly Property lblProgressStandort As Galnelio.Controls.Label
+        Get
+            Return Me.labStandorteUpdateWert
+        End Get
+    End Property
+
     Private ReadOnly Property lblProgrammProzent As Galnelio.Controls.Label
         Get
             Return Me.labProgrammUpdateWert
