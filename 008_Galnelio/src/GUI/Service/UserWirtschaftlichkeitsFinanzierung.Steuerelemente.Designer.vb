@@ -97,5 +97,27 @@ Namespace GUI.Service
         Friend WithEvents txtVerguetungssatz As Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents txtVersicherung As Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents txtWartung As Galnelio.Controls.TextBoxMaskedLanguage
+
+        ' Die Felder der Ertragsteuern und der Kostenerstattung, die der Code liest und setzt.
+        Friend WithEvents GroupBoxErtragsseuern As New Galnelio.Controls.GroupBoxLanguage
+        Friend WithEvents ComboBoxErtragsseuern_Rechtsform As New Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents LabelErtragsseuer_Anerkennung_Empfaenger As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownErtragsseuern_MwSt_basis As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDownErtragsseuern_MwSt_Betrag As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDownErtragsseuern_KStSoli_EmpfanegerErst As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Betrag_Netto As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Betrag_brutto As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Kostenerstattung As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Kapitalertrag_Euro_kStpfl_Erstatt As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Gewerbesteuer_Euro_kStpfl_Erstatt As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Solidaritaetszuschlag_Euro As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDown_Kirchensteuer_Euro As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDownSatz As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents NumericUpDownAnteilFinanzierung As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents CheckBoxNK_LeistungsIndex As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents panelEinkommen As New System.Windows.Forms.Panel
+        Friend WithEvents panelKoerperschaftssteuer As New System.Windows.Forms.Panel
+        Friend WithEvents labelEinkommenZu_versteuerndes As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents labelZusatzInvestionskosten As New Galnelio.Controls.LabelLanguage
     End Class
 End Namespace
