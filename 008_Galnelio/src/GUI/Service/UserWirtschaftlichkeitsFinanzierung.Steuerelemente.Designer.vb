@@ -119,5 +119,16 @@ Namespace GUI.Service
         Friend WithEvents panelKoerperschaftssteuer As New System.Windows.Forms.Panel
         Friend WithEvents labelEinkommenZu_versteuerndes As New Galnelio.Controls.LabelLanguage
         Friend WithEvents labelZusatzInvestionskosten As New Galnelio.Controls.LabelLanguage
+
+        ' Die Eingaben der zweiten bis vierten Vergütungsperiode (Jahr, Beginn, Vergütung).
+        Friend WithEvents txtJahr2 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtJahr3 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents txtJahr4 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents periode2Von As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents periode3Von As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents VergütungInEuro2 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents VergütungInEuro3 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents VergütungInProzent2 As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents VergütungInProzent3 As New Galnelio.Controls.TextBoxMaskedLanguage
     End Class
 End Namespace
