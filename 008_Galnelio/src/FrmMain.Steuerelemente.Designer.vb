@@ -79,4 +79,42 @@ Partial Public Class FrmMain
     Friend WithEvents WizardBack As New Galnelio.Controls.ButtonLanguage
     Friend WithEvents ucRoofPointPosition As Galnelio.Controls.PVObjektPosition
 
+    ' Die Bereiche, die initializitions (FrmMain.11) anordnet.
+    Friend WithEvents pnlMainContainer As New Galnelio.Controls.Panel
+    Friend WithEvents pnlMain_Mainmenu As New Galnelio.Controls.Panel
+    Friend WithEvents pnlMainMenu As New Galnelio.Controls.Panel
+    Friend WithEvents pnlUpperRight As New Galnelio.Controls.Panel
+    Friend WithEvents picOben As New System.Windows.Forms.PictureBox
+    Friend WithEvents picUnten As New System.Windows.Forms.PictureBox
+    Friend WithEvents PnlMain2 As New Galnelio.Controls.Panel
+    Friend WithEvents pnlAllgemein As New Galnelio.Controls.Panel
+    Friend WithEvents PnlLinks As New Galnelio.Controls.Panel
+    Friend WithEvents LinienPanelGeneralTool As New Galnelio.Controls.Panel
+    Friend WithEvents LinienPanelSpezialTool As New Galnelio.Controls.Panel
+    Friend WithEvents lblFirmenInfos As New Galnelio.Controls.Label
+    Friend WithEvents tabMain As New System.Windows.Forms.TabControl
+    Friend WithEvents tabModul As New System.Windows.Forms.TabControl
+    Friend WithEvents spnMain As New System.Windows.Forms.SplitContainer
+    Friend WithEvents PanelDxfR As New Galnelio.Controls.Panel
+
+    ' Die Menüleiste und ihre Einträge, die prepareMenueBar (FrmMain.16) einrichtet.
+    Friend WithEvents MenuStripMain As New Galnelio.Controls.MenuStrip
+    Friend WithEvents mnuDatei As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuBearbeiten As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuAnsicht As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuProjekt As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuBerechnung As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuHilfe As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuExtras As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuOptionen As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuEinstellungen As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuAdministration As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuDatenbank As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuSynchronisation As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuWetterdaten As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuInfo As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuImport As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuExport As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
+    Friend WithEvents mnuSeparatorExtras As New System.Windows.Forms.ToolStripSeparator
+
 End Class
