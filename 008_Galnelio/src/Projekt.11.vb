@@ -139,9 +139,9 @@ Partial Public Class Projekt
                                     ' The empty Hersteller check applies to the inverter here as
                                     ' well, even though the connection belongs to the DC
                                     ' disconnector.
-                                    If tmpVerschaltung.DCFreischalter.Artikel IsNot Nothing AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.Anschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.Anschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.Wechselrichter.Hersteller.Equals("") Then
-                                        DCFWRStecker = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        DCFWRBuchse = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
+                                    If tmpVerschaltung.DCFreischalter.Artikel IsNot Nothing AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.Wechselrichter.Hersteller.Equals("") Then
+                                        DCFWRStecker = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss, Galnelio.Typ.Stecker.STECKER)
+                                        DCFWRBuchse = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         If DCFWRStecker IsNot Nothing AndAlso DCFWRBuchse IsNot Nothing Then
                                             ' The far end uses the same count as the inverter end,
                                             ' the number of generator inputs.
@@ -171,9 +171,9 @@ Partial Public Class Projekt
                                 If Strecke.Von Is getPerepherie(Galnelio.Typ.PerepherieIndex.YST) Then
                                     ' For a Y-connector feeding the inverter, only the Eingang
                                     ' connection is used for both halves of the pair.
-                                    If tmpVerschaltung.YStecker IsNot Nothing AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.Wechselrichter.Hersteller.Equals("") Then
-                                        YSTWRStecker = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        YSTWRBuchse = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
+                                    If tmpVerschaltung.YStecker IsNot Nothing AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschlussart.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschlussart.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.Wechselrichter.Hersteller.Equals("") Then
+                                        YSTWRStecker = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschlussart, Galnelio.Typ.Stecker.STECKER)
+                                        YSTWRBuchse = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschlussart, Galnelio.Typ.Stecker.BUCHSE)
                                         If YSTWRStecker IsNot Nothing AndAlso YSTWRBuchse IsNot Nothing Then
                                             YSTWRSteckerBuchse = New SteckerBuchse(YSTWRBuchse, YSTWRStecker, Strecke.Von, tmpVerschaltung.getPVGenerator.getAnzahlEingaenge)
                                             If tmpVerschaltung.Verkabelung.SteckerBuchsen Is Nothing Then
@@ -217,10 +217,10 @@ Partial Public Class Projekt
                                 ' Unlike the inverter case, there is no Hersteller check here.
                                 ' Only the disconnector's own connection decides whether pairs are
                                 ' created.
-                                If tmpVerschaltung.DCFreischalter.Artikel IsNot Nothing AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.Anschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.Anschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) Then
+                                If tmpVerschaltung.DCFreischalter.Artikel IsNot Nothing AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) Then
 
-                                    DCFStecker = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                    DCFBuchse = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
+                                    DCFStecker = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss, Galnelio.Typ.Stecker.STECKER)
+                                    DCFBuchse = getVerbindung(tmpVerschaltung.DCFreischalter.Artikel.DCAnschluss, Galnelio.Typ.Stecker.BUCHSE)
                                     ' These values are reset for every run because the variables
                                     ' are declared outside the loops. Without the reset, a run
                                     ' whose Von matches none of the cases below would reuse the
@@ -411,13 +411,13 @@ Partial Public Class Projekt
                                 ' Both the Eingang and the Ausgang of the Y-connector must be
                                 ' present and plug-type. If either is KLEMME or UNBEKANNT, nothing
                                 ' is added for this end.
-                                If tmpVerschaltung.YStecker.Eingang IsNot Nothing AndAlso tmpVerschaltung.YStecker.Ausgang IsNot Nothing AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.YStecker.Ausgang.Anschluss.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Ausgang.Anschluss.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) Then
+                                If tmpVerschaltung.YStecker.Eingang IsNot Nothing AndAlso tmpVerschaltung.YStecker.Ausgang IsNot Nothing AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschlussart.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Eingang.Anschlussart.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) AndAlso Not tmpVerschaltung.YStecker.Ausgang.Anschlussart.Equals(Galnelio.Typ.Anschluss.KLEMME) AndAlso Not tmpVerschaltung.YStecker.Ausgang.Anschlussart.Equals(Galnelio.Typ.Anschluss.UNBEKANNT) Then
 
                                     ' Unlike the other devices, the two halves come from different
                                     ' connections: the Stecker from the Ausgang and the Buchse
                                     ' from the Eingang.
-                                    YSTStecker = getVerbindung(tmpVerschaltung.YStecker.Ausgang.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                    YSTBuchse = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
+                                    YSTStecker = getVerbindung(tmpVerschaltung.YStecker.Ausgang.Anschlussart, Galnelio.Typ.Stecker.STECKER)
+                                    YSTBuchse = getVerbindung(tmpVerschaltung.YStecker.Eingang.Anschlussart, Galnelio.Typ.Stecker.BUCHSE)
                                     YSTGegenStecker = Nothing
                                     YSTGegenBuchse = Nothing
                                     YSTAnzahl = 0

@@ -50,6 +50,18 @@ Namespace Galnelio.Auslegung.Kombination
             Return m_listKombinationen.Count - 1
         End Function
 
+        ''' <summary>Hängt die Kombination an; p_Manuell: eine fixierte manuelle Kombination (als manuell bearbeitet markiert).</summary>
+        Public Function AddKombination(ByVal p_Kombination As Data, ByVal p_Manuell As Boolean) As Integer
+            If p_Manuell AndAlso p_Kombination IsNot Nothing Then p_Kombination.ManuellBearbeitet = True
+            Return addKombination(p_Kombination)
+        End Function
+
+        ''' <summary>Die Liste hält danach nur noch diese Kombination.</summary>
+        Public Sub Replace(ByVal p_Kombination As Data)
+            m_listKombinationen.Clear()
+            m_listKombinationen.Add(p_Kombination)
+        End Sub
+
         Public Sub Add(ByVal p_Kombination As Data)
             m_listKombinationen.Add(p_Kombination)
         End Sub

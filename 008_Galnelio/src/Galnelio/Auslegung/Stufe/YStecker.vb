@@ -7,6 +7,20 @@ Namespace Galnelio.Auslegung.Stufe
         Inherits Base
         Public Property YSteckerStecker As Galnelio.Artikel.Verbindung
         Public Property YSteckerBuchse As Galnelio.Artikel.Verbindung
+
+        ''' <summary>Die Eingangsseite des Y-Steckers (seine Buchse).</summary>
+        Public ReadOnly Property Eingang As Galnelio.Artikel.Verbindung
+            Get
+                Return YSteckerBuchse
+            End Get
+        End Property
+
+        ''' <summary>Die Ausgangsseite des Y-Steckers (sein Stecker).</summary>
+        Public ReadOnly Property Ausgang As Galnelio.Artikel.Verbindung
+            Get
+                Return YSteckerStecker
+            End Get
+        End Property
     End Class
 
 End Namespace

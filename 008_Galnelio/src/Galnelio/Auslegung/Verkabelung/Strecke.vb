@@ -54,6 +54,11 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return Kabel.Nennquerschnitt_mm2
         End Function
 
+        ''' <summary>Eine Kopie der Strecke (dasselbe Kabel, dieselben Werte).</summary>
+        Public Function copy() As Strecke
+            Return New Strecke(Kabel, EinfacheLaenge_m, Stecker, StreckenTyp, Anschluss, Anzahl)
+        End Function
+
     End Class
 
 End Namespace

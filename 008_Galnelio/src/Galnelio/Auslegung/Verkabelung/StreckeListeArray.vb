@@ -9,6 +9,11 @@ Namespace Galnelio.Auslegung.Verkabelung
         Public Sub addStreckeliste(ByVal p_StreckeList As StreckeList)
             StreckeListen.Add(p_StreckeList)
         End Sub
+
+        ''' <summary>Die Anzahl der Streckenlisten.</summary>
+        Public Function getLength() As Integer
+            Return StreckeListen.Count
+        End Function
     End Class
 
 End Namespace
