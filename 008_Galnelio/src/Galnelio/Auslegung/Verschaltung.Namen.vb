@@ -179,6 +179,14 @@ Namespace Galnelio.Auslegung
             Return DCFreischalterStufe
         End Function
 
+        ' Die weiteren Stufen, die die Stückliste (Projekt) liest; Nothing, solange die Auslegung keine setzt.
+        Public Property DCSicherung As Galnelio.Auslegung.Stufe.DCSicherung
+        Public Property Ueberspannungsschutz As Galnelio.Auslegung.Stufe.Ueberspannungsschutz
+        Public Property Energiezaehler As Galnelio.Auslegung.Stufe.Energiezaehler
+        Public Property ACFreischalter As Galnelio.Auslegung.Stufe.Freischalter
+        Public Property Generatoranschlusskasten As Galnelio.Auslegung.Stufe.Generatoranschlusskasten
+        Public Property Einspeisemanagement As Galnelio.Auslegung.Stufe.Einspeisemanagement
+
     End Class
 
 End Namespace
