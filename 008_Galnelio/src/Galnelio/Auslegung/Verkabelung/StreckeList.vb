@@ -42,6 +42,10 @@ Namespace Galnelio.Auslegung.Verkabelung
         Public Function getKabelstrecke(ByVal p_Index As Integer) As IStrecke
             Return Strecken(p_Index)
         End Function
+
+        Public Function getStrecke(ByVal p_Index As Integer) As IStrecke
+            Return Strecken(p_Index)
+        End Function
     End Class
 
 End Namespace
