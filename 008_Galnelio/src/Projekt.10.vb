@@ -25,14 +25,14 @@ Partial Public Class Projekt
     ''' <summary>
     ''' Returns 0 for an empty list. A list of Nothing throws.
     ''' </summary>
-    Private Function getKabellaengeVonKombinationen(ByVal p_mArrVerschaltungen As List(Of Verschaltung), ByVal p_Nennquerschnitt As Double) As Decimal
+    Private Function getKabellaengeVonKombinationen(ByVal p_mArrVerschaltungen As List(Of Auslegung.Verschaltung), ByVal p_Nennquerschnitt As Double) As Decimal
         Dim l_KabelLaenge As Decimal = 0
         For i = 0 To p_mArrVerschaltungen.Count - 1
             l_KabelLaenge += Me.getKabellaengeVonKombination(p_mArrVerschaltungen(i), p_Nennquerschnitt)
         Next
         Return l_KabelLaenge
     End Function
-    Private Function getKabellaengeVonKombination(ByVal p_mArrVerschaltungen As Verschaltung, ByVal p_Nennquerschnitt As Double) As Decimal
+    Private Function getKabellaengeVonKombination(ByVal p_mArrVerschaltungen As Auslegung.Verschaltung, ByVal p_Nennquerschnitt As Double) As Decimal
         Dim l_KabelLaenge As Decimal
         ' A missing connection adds 0 to the total.
         If p_mArrVerschaltungen Is Nothing Then
@@ -61,7 +61,7 @@ Partial Public Class Projekt
     ''' Berechnet die Anzahl der Buchsen und Stecker für eine Alvavel-Kombination
     ''' </summary>
     Private Sub calcbuchsenundSteckerAlvavel(ByVal p_kombination As Kombination.Data)
-        Dim l_mArrVerschaltungen As Verschaltung
+        Dim l_mArrVerschaltungen As Auslegung.Verschaltung
         Dim l_mArrStrecke As Verkabelung.StreckeList
 
         Dim l_StartVerbinder As Artikel.Verbindung = Nothing
@@ -76,8 +76,8 @@ Partial Public Class Projekt
             End If
             ' Clearing first keeps repeated calls from piling up entries. Connections skipped
             ' above keep their old list.
-            If l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe IsNot Nothing Then
-                l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe.Clear()
+            If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe IsNot Nothing Then
+                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Clear()
             End If
             For Each l_mArrStrecke In l_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
                 l_EndVerbinder = New Artikel.Verbindung(Galnelio.Typ.Anschluss.MC4, Galnelio.Typ.Stecker.STECKER)
@@ -89,10 +89,10 @@ Partial Public Class Projekt
                     l_SteckerBuchse = New Stufe.SteckerBuchse(l_StartVerbinder, l_EndVerbinder, l_mArrStrecke.Nennquerschnitt, l_mArrStrecke.ToArray().GetLength(0) * 2)
 
                     ' The list is created only when the first entry is added.
-                    If l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe Is Nothing Then
-                        l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe = New Artikel.SteckerBuchseListe
+                    If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe Is Nothing Then
+                        l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe = New Artikel.SteckerBuchseListe
                     End If
-                    l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe.Add(l_SteckerBuchse)
+                    l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Add(l_SteckerBuchse)
                 End If
             Next
         Next
@@ -102,7 +102,7 @@ Partial Public Class Projekt
     ''' Berechnet die Anzahl der Buchsen und Stecker für eine Buderus-Kombination.
     ''' </summary>
     Private Sub calcbuchsenundSteckerBuderus(ByVal p_kombination As Kombination.Data)
-        Dim l_mArrVerschaltungen As Verschaltung
+        Dim l_mArrVerschaltungen As Auslegung.Verschaltung
         Dim l_mArrStrecke As Verkabelung.StreckeList
         Dim l_StartVerbinder As Artikel.Verbindung = Nothing
         Dim l_anzbuchsen As Integer = 0
@@ -121,8 +121,8 @@ Partial Public Class Projekt
             End If
             ' Clearing first keeps repeated calls from piling up entries. Connections skipped
             ' above keep their old list.
-            If l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe IsNot Nothing Then
-                l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe.Clear()
+            If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe IsNot Nothing Then
+                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Clear()
             End If
             For Each l_mArrStrecke In l_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
                 l_ArrStrecke = l_mArrStrecke.ToArray()
@@ -136,10 +136,10 @@ Partial Public Class Projekt
                         ' the third argument.
                         l_SteckerBuchse = New Stufe.SteckerBuchse(l_EndVerbinder, l_StartVerbinder, l_anzbuchsen, 1)
 
-                        If l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe Is Nothing Then
-                            l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe = New Artikel.SteckerBuchseListe
+                        If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe Is Nothing Then
+                            l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe = New Artikel.SteckerBuchseListe
                         End If
-                        l_mArrVerschaltungen.Verkabelung.SteckerBuchsenListe.Add(l_SteckerBuchse)
+                        l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Add(l_SteckerBuchse)
                         ' The counter is never reset, so it runs across every connection and run
                         ' list in the combination. Runs of 2 and 3 get the values 0 to 4.
                         l_anzbuchsen += 1

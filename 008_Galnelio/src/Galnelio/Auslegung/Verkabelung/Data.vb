@@ -25,6 +25,12 @@ Namespace Galnelio.Auslegung.Verkabelung
                 Return tabelle
             End Get
         End Property
+
+        ''' <summary>Die Streckenlisten der Verkabelung (Nothing ohne Streckenlisten).</summary>
+        Public Function getStreckenlisten() As List(Of StreckeList)
+            If KabelStreckeListeArr Is Nothing Then Return Nothing
+            Return KabelStreckeListeArr.StreckeListen
+        End Function
     End Class
 
 End Namespace
