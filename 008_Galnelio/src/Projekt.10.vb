@@ -38,8 +38,8 @@ Partial Public Class Projekt
         If p_mArrVerschaltungen Is Nothing Then
             Return l_KabelLaenge
         End If
-        For Each l_Streckenliste As Verkabelung.StreckeList In p_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
-            For Each l_Strecke As Verkabelung.Strecke In l_Streckenliste.ToArray()
+        For Each l_Streckenliste As Auslegung.Verkabelung.StreckeList In p_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
+            For Each l_Strecke As Auslegung.Verkabelung.Strecke In l_Streckenliste.ToArray()
                 ' Runs that are not bulk cable are never counted.
                 If l_Strecke.Art <> Galnelio.Typ.Strecke.METERWARE Then
                     Continue For
@@ -60,9 +60,9 @@ Partial Public Class Projekt
     ''' <summary>
     ''' Berechnet die Anzahl der Buchsen und Stecker für eine Alvavel-Kombination
     ''' </summary>
-    Private Sub calcbuchsenundSteckerAlvavel(ByVal p_kombination As Kombination.Data)
+    Private Sub calcbuchsenundSteckerAlvavel(ByVal p_kombination As Auslegung.Kombination.Data)
         Dim l_mArrVerschaltungen As Auslegung.Verschaltung
-        Dim l_mArrStrecke As Verkabelung.StreckeList
+        Dim l_mArrStrecke As Auslegung.Verkabelung.StreckeList
 
         Dim l_StartVerbinder As Artikel.Verbindung = Nothing
         Dim l_EndVerbinder As Artikel.Verbindung = Nothing
@@ -101,9 +101,9 @@ Partial Public Class Projekt
     ''' <summary>
     ''' Berechnet die Anzahl der Buchsen und Stecker für eine Buderus-Kombination.
     ''' </summary>
-    Private Sub calcbuchsenundSteckerBuderus(ByVal p_kombination As Kombination.Data)
+    Private Sub calcbuchsenundSteckerBuderus(ByVal p_kombination As Auslegung.Kombination.Data)
         Dim l_mArrVerschaltungen As Auslegung.Verschaltung
-        Dim l_mArrStrecke As Verkabelung.StreckeList
+        Dim l_mArrStrecke As Auslegung.Verkabelung.StreckeList
         Dim l_StartVerbinder As Artikel.Verbindung = Nothing
         Dim l_anzbuchsen As Integer = 0
         Dim l_EndVerbinder As Artikel.Verbindung = Nothing
