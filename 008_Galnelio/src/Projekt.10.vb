@@ -41,18 +41,18 @@ Partial Public Class Projekt
         For Each l_Streckenliste As Auslegung.Verkabelung.StreckeList In p_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
             For Each l_Strecke As Auslegung.Verkabelung.Strecke In l_Streckenliste.ToArray()
                 ' Runs that are not bulk cable are never counted.
-                If l_Strecke.Art <> Galnelio.Typ.Strecke.METERWARE Then
+                If l_Strecke.StreckenTyp <> Galnelio.Typ.Strecke.METERWARE Then
                     Continue For
                 End If
                 ' Only runs whose cable has exactly this cross-section count. The Double values
                 ' are compared for exact equality, so a run at 6.0 adds nothing to a total for
                 ' 4.0.
-                If p_Nennquerschnitt <> l_Strecke.Kabel.Nennquerschnitt Then
+                If p_Nennquerschnitt <> l_Strecke.Kabel.Nennquerschnitt_mm2 Then
                     Continue For
                 End If
                 ' Each matching bulk run adds twice its distance. For example, runs of 12.5 and 4
                 ' give 2*12.5 + 2*4 = 33.
-                l_KabelLaenge = CDec(l_KabelLaenge + 2 * l_Strecke.Distance)
+                l_KabelLaenge = CDec(l_KabelLaenge + 2 * l_Strecke.Laenge)
             Next
         Next
         Return l_KabelLaenge
