@@ -77,7 +77,7 @@ Partial Public Class Projekt
             ' Clearing first keeps repeated calls from piling up entries. Connections skipped
             ' above keep their old list.
             If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe IsNot Nothing Then
-                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Clear()
+                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.SteckerBuchsen.Clear()
             End If
             For Each l_mArrStrecke In l_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
                 l_EndVerbinder = New Artikel.Verbindung(Galnelio.Typ.Anschluss.MC4, Galnelio.Typ.Stecker.STECKER)
@@ -92,7 +92,7 @@ Partial Public Class Projekt
                     If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe Is Nothing Then
                         l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe = New Artikel.SteckerBuchseListe
                     End If
-                    l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Add(l_SteckerBuchse)
+                    l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.addSteckerBuchsen(l_SteckerBuchse)
                 End If
             Next
         Next
@@ -122,7 +122,7 @@ Partial Public Class Projekt
             ' Clearing first keeps repeated calls from piling up entries. Connections skipped
             ' above keep their old list.
             If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe IsNot Nothing Then
-                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Clear()
+                l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.SteckerBuchsen.Clear()
             End If
             For Each l_mArrStrecke In l_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
                 l_ArrStrecke = l_mArrStrecke.ToArray()
@@ -139,7 +139,7 @@ Partial Public Class Projekt
                         If l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe Is Nothing Then
                             l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe = New Artikel.SteckerBuchseListe
                         End If
-                        l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.Add(l_SteckerBuchse)
+                        l_mArrVerschaltungen.Verkabelung.SteckerBuchseListe.addSteckerBuchsen(l_SteckerBuchse)
                         ' The counter is never reset, so it runs across every connection and run
                         ' list in the combination. Runs of 2 and 3 get the values 0 to 4.
                         l_anzbuchsen += 1
