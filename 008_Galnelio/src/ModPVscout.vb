@@ -16,4 +16,8 @@ Partial Public Module ModPVscout
 
 #End Region 'Properties Haupt Dialog
 
+    Public Function getMainForm() As FrmMain
+        Return g_dlgMain
+    End Function
+
 End Module

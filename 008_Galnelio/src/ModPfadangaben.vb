@@ -424,4 +424,10 @@ Public Module ModPfadangaben
     End Function
 #End Region
 
+#Region "Public Function getTempPath As String"
+    Public Function getTempPath() As String
+        Return System.IO.Path.GetTempPath()
+    End Function
+#End Region
+
 End Module
