@@ -305,6 +305,13 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Ob das Projekt eine Dachzeichnung hat.</summary>
+    Public ReadOnly Property istDachzeichnung() As Boolean
+        Get
+            Return Daecherliste.Count > 0
+        End Get
+    End Property
+
     Public Function getDaecher() As DaecherListe
         Return Daecherliste
     End Function
@@ -407,6 +414,13 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die vom Anwender gesetzte Höhe (ungesetzt -40000).</summary>
+    Public ReadOnly Property HNN() As Decimal
+        Get
+            Return m_BenutzerHNN_m
+        End Get
+    End Property
+
     ''' <summary>Die Programmversion, mit der die Projektdatei geschrieben wurde.</summary>
     Private ReadOnly Property Projektdateiversion() As System.Version
         Get
@@ -444,6 +458,19 @@ Partial Public Class Projekt
     Public ReadOnly Property Lastgang_Typ() As String
         Get
             Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
+    Public ReadOnly Property Lastgangprofil() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
+    ''' <summary>Der Jahresverbrauch (kWh) des Lastprofils, Lastprofil_Gesamtleistung_kWh.</summary>
+    Public ReadOnly Property Jahresverbrauch() As Decimal
+        Get
+            Return m_Lastprofil_Gesamtleistung_kWh
         End Get
     End Property
 
