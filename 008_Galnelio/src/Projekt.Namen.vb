@@ -421,6 +421,11 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Setzt die vom Anwender gesetzte Höhe (BenutzerHNN_m).</summary>
+    Public Sub setERstelltHNN(ByVal p_Hnn As Decimal)
+        m_BenutzerHNN_m = p_Hnn
+    End Sub
+
     ''' <summary>Die Programmversion, mit der die Projektdatei geschrieben wurde.</summary>
     Private ReadOnly Property Projektdateiversion() As System.Version
         Get
