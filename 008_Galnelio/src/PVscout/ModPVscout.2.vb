@@ -79,11 +79,11 @@ Partial Public Module ModPVscout
         End Try
         ' A zero dimension (empty, unparsable or entered as 0) becomes 1000 in the new drawing, so
         ' the geometry below never gets a zero side.
-        neueDachzeichnung.Abmessung1 = CDec(IIf(abmessung1 = 0, 1000, abmessung1))
-        neueDachzeichnung.Abmessung2 = CDec(IIf(abmessung2 = 0, 1000, abmessung2))
-        neueDachzeichnung.Abmessung3 = CDec(IIf(abmessung3 = 0, 1000, abmessung3))
-        neueDachzeichnung.Abmessung4 = CDec(IIf(abmessung4 = 0, 1000, abmessung4))
-        neueDachzeichnung.Abmessung5 = CDec(IIf(abmessung5 = 0, 1000, abmessung5))
+        neueDachzeichnung.DachAbmessung_a_mm = CDec(IIf(abmessung1 = 0, 1000, abmessung1))
+        neueDachzeichnung.DachAbmessung_b_mm = CDec(IIf(abmessung2 = 0, 1000, abmessung2))
+        neueDachzeichnung.DachAbmessung_c_mm = CDec(IIf(abmessung3 = 0, 1000, abmessung3))
+        neueDachzeichnung.DachAbmessung_d_mm = CDec(IIf(abmessung4 = 0, 1000, abmessung4))
+        neueDachzeichnung.DachAbmessung_e_mm = CDec(IIf(abmessung5 = 0, 1000, abmessung5))
 
         Try
             ' CInt rounds half to even, so 2.0005 * 1000 = 2000.5 becomes 2000.
@@ -145,7 +145,7 @@ Partial Public Module ModPVscout
         End If
 
         ' The geometry is built from the defaulted dimensions and needs Dachart to be set first.
-        neueDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, False, neueDachzeichnung.Abmessung1, neueDachzeichnung.Abmessung2, neueDachzeichnung.Abmessung3, neueDachzeichnung.Abmessung4, neueDachzeichnung.Abmessung5)
+        neueDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, False, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
 
         'AZIMUT
         Try
@@ -312,13 +312,13 @@ Partial Public Module ModPVscout
                             If AktuelleDachzeichnung.ListeDachEckpunkte IsNot Nothing Then
                                 AktuelleDachzeichnung.ListeDachEckpunkte.Clear()
                             End If
-                            AktuelleDachzeichnung.Abmessung1 = abmessung1
-                            AktuelleDachzeichnung.Abmessung2 = abmessung2
-                            AktuelleDachzeichnung.Abmessung3 = abmessung3
-                            AktuelleDachzeichnung.Abmessung4 = abmessung4
-                            AktuelleDachzeichnung.Abmessung5 = abmessung5
+                            AktuelleDachzeichnung.DachAbmessung_a_mm = abmessung1
+                            AktuelleDachzeichnung.DachAbmessung_b_mm = abmessung2
+                            AktuelleDachzeichnung.DachAbmessung_c_mm = abmessung3
+                            AktuelleDachzeichnung.DachAbmessung_d_mm = abmessung4
+                            AktuelleDachzeichnung.DachAbmessung_e_mm = abmessung5
                             AktuelleDachzeichnung.ModuleDachkantenparallel = neueDachzeichnung.ModuleDachkantenparallel
-                            AktuelleDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, neueDachzeichnung.Abmessung1, neueDachzeichnung.Abmessung2, neueDachzeichnung.Abmessung3, neueDachzeichnung.Abmessung4, neueDachzeichnung.Abmessung5)
+                            AktuelleDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
                             If AktuelleDachzeichnung.ListeDachkonstruktion IsNot Nothing Then
                                 AktuelleDachzeichnung.ListeDachkonstruktion = New List(Of Galnelio.Dachzeichnung.Data.Dachkonstruktion)
                             End If

@@ -554,6 +554,9 @@ Namespace PVscout.Dachzeichnung
         Public Property AnzahlFelder As Integer
         Public Property AnzahlModulreihen As Integer
         Public Property Belegung As Object
+        ' Set by the generator data screen (ModPVscout.2): metal roof, and whether the module layout is still current.
+        Public Property IstMetalldach As Boolean
+        Public Property BelegungAktuell As Boolean
         Public Property Berechnungsgrundlage As Object
         Public Property Danr3 As Integer
         Public Property LeistungGesamt As Double

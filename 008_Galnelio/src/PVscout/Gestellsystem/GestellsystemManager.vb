@@ -1071,5 +1071,14 @@ Namespace PVscout.Gestellsystem
 
         End Function
 
+        ''' <summary>
+        ''' Name of the embedded resource stream that pictures the rail type (its NameResourceStreamIcon),
+        ''' String.Empty where it names none.
+        ''' </summary>
+        Public Shared Function GetGestellsystemBild(ByVal p_Schienentyp As Global.elmenia.Typ.Schienentyp) As String
+            If String.IsNullOrEmpty(p_Schienentyp.NameResourceStreamIcon) Then Return String.Empty
+            Return p_Schienentyp.NameResourceStreamIcon
+        End Function
+
     End Class
 End Namespace
