@@ -557,6 +557,16 @@ Namespace PVscout.Dachzeichnung
         ' Set by the generator data screen (ModPVscout.2): metal roof, and whether the module layout is still current.
         Public Property IstMetalldach As Boolean
         Public Property BelegungAktuell As Boolean
+
+        ''' <summary>
+        ''' The drawing's module fields (ListeModulfelder) as an array, for the print pages; Nothing where the list is.
+        ''' </summary>
+        Public ReadOnly Property Modulfelder As Galnelio.Dachzeichnung.Data.Modulfield()
+            Get
+                If Me.ListeModulfelder Is Nothing Then Return Nothing
+                Return Me.ListeModulfelder.ToArray()
+            End Get
+        End Property
         Public Property Berechnungsgrundlage As Object
         Public Property Danr3 As Integer
         Public Property LeistungGesamt As Double
