@@ -101,7 +101,7 @@ Partial Public Class FrmPVModule
 
     ''' <summary>
     ''' With p_i = -1, Name and Beschreibung each get the marker plus 1 appended, so "X" becomes
-    ''' "X_&lt;marker&gt;_1". Empty texts stay empty, and Bezeichnung is never changed.
+    ''' "X_&lt;marker&gt;_1". Empty texts stay empty; Name is the article text (Bezeichnung), Beschreibung the second description.
     ''' </summary>
     Private Sub renamePVModuleWegenKopieren(ByRef p_newPVmodule As PVModul, Optional ByVal p_i As Integer = -1)
         Dim needsNewName As Boolean
@@ -109,22 +109,22 @@ Partial Public Class FrmPVModule
         additional = "_" & Galnelio.Sprache.Language.getText("12-121-0139") & "_"
         needsNewName = False
         ' True as soon as the marker is missing from any one of the three texts.
-        needsNewName = p_newPVmodule.ArtikelText.Name.IndexOf(additional) = -1 OrElse p_newPVmodule.ArtikelText.Beschreibung.IndexOf(additional) = -1 OrElse p_newPVmodule.Bezeichnung.IndexOf(additional) = -1
+        needsNewName = p_newPVmodule.ArtikelText.Bezeichnung.IndexOf(additional) = -1 OrElse p_newPVmodule.Beschreibung2.Bezeichnung.IndexOf(additional) = -1 OrElse p_newPVmodule.Bezeichnung.ToString().IndexOf(additional) = -1
         If p_i <> -1 AndAlso needsNewName Then
-            If Not String.IsNullOrEmpty(p_newPVmodule.ArtikelText.Name) Then
+            If Not String.IsNullOrEmpty(p_newPVmodule.ArtikelText.Bezeichnung) Then
                 ' For p_i = 3 this turns "_<marker>_2" into "_<marker>_3"; for p_i = 0 it turns
                 ' the bare marker into "_<marker>_0".
-                p_newPVmodule.ArtikelText.Name = p_newPVmodule.ArtikelText.Name.Replace(additional & IIf(p_i >= 1, p_i - 1, String.Empty), additional & p_i)
+                p_newPVmodule.ArtikelText.Bezeichnung = p_newPVmodule.ArtikelText.Bezeichnung.Replace(additional & IIf(p_i >= 1, p_i - 1, String.Empty), additional & p_i)
             End If
-            If Not String.IsNullOrEmpty(TryCast(p_newPVmodule.ArtikelText, Galnelio.Datentypen.ArtikelText).Beschreibung) Then
-                p_newPVmodule.ArtikelText.Beschreibung = p_newPVmodule.ArtikelText.Beschreibung.Replace(additional & IIf(p_i >= 1, p_i - 1, String.Empty), additional & p_i)
+            If Not String.IsNullOrEmpty(p_newPVmodule.Beschreibung2.Bezeichnung) Then
+                p_newPVmodule.Beschreibung2.Bezeichnung = p_newPVmodule.Beschreibung2.Bezeichnung.Replace(additional & IIf(p_i >= 1, p_i - 1, String.Empty), additional & p_i)
             End If
         Else
-            If Not String.IsNullOrEmpty(p_newPVmodule.ArtikelText.Name) Then
-                p_newPVmodule.ArtikelText.Name = p_newPVmodule.ArtikelText.Name & additional & 1
+            If Not String.IsNullOrEmpty(p_newPVmodule.ArtikelText.Bezeichnung) Then
+                p_newPVmodule.ArtikelText.Bezeichnung = p_newPVmodule.ArtikelText.Bezeichnung & additional & 1
             End If
-            If Not String.IsNullOrEmpty(p_newPVmodule.ArtikelText.Beschreibung) Then
-                p_newPVmodule.ArtikelText.Beschreibung = p_newPVmodule.ArtikelText.Beschreibung & additional & 1
+            If Not String.IsNullOrEmpty(p_newPVmodule.Beschreibung2.Bezeichnung) Then
+                p_newPVmodule.Beschreibung2.Bezeichnung = p_newPVmodule.Beschreibung2.Bezeichnung & additional & 1
             End If
         End If
     End Sub

@@ -70,7 +70,7 @@ Partial Public Class FrmPVSpeicher
         istKopie = False
         ' Name is only checked for the marker here; it is never renamed below.
         istKopie = p_newPVspeicher.ArtikelText.Bezeichnung.IndexOf(kopieText) <> -1 _
-            OrElse p_newPVspeicher.ArtikelText.Beschreibung.IndexOf(kopieText) <> -1 _
+            OrElse p_newPVspeicher.Beschreibung.Bezeichnung.IndexOf(kopieText) <> -1 _
             OrElse p_newPVspeicher.Name.IndexOf(kopieText) <> -1
 
         ' With p_i = -1 or no copy marker yet, marker plus 1 is appended. Otherwise the previous
@@ -80,15 +80,15 @@ Partial Public Class FrmPVSpeicher
             If Not IsNothing(p_newPVspeicher.ArtikelText.Bezeichnung) Then
                 p_newPVspeicher.ArtikelText.Bezeichnung = p_newPVspeicher.ArtikelText.Bezeichnung & kopieText & 1
             End If
-            If Not IsNothing(p_newPVspeicher.ArtikelText.Beschreibung) Then
-                p_newPVspeicher.ArtikelText.Beschreibung = p_newPVspeicher.ArtikelText.Beschreibung & kopieText & 1
+            If Not IsNothing(p_newPVspeicher.Beschreibung.Bezeichnung) Then
+                p_newPVspeicher.Beschreibung.Bezeichnung = p_newPVspeicher.Beschreibung.Bezeichnung & kopieText & 1
             End If
         Else
             If Not IsNothing(p_newPVspeicher.ArtikelText.Bezeichnung) Then
                 p_newPVspeicher.ArtikelText.Bezeichnung = p_newPVspeicher.ArtikelText.Bezeichnung.Replace(kopieText & IIf(p_i >= 1, p_i - 1, ""), kopieText & p_i)
             End If
-            If Not IsNothing(p_newPVspeicher.ArtikelText.Beschreibung) Then
-                p_newPVspeicher.ArtikelText.Beschreibung = p_newPVspeicher.ArtikelText.Beschreibung.Replace(kopieText & IIf(p_i >= 1, p_i - 1, ""), kopieText & p_i)
+            If Not IsNothing(p_newPVspeicher.Beschreibung.Bezeichnung) Then
+                p_newPVspeicher.Beschreibung.Bezeichnung = p_newPVspeicher.Beschreibung.Bezeichnung.Replace(kopieText & IIf(p_i >= 1, p_i - 1, ""), kopieText & p_i)
             End If
         End If
 
