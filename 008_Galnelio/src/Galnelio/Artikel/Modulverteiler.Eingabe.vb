@@ -92,6 +92,13 @@ Namespace Galnelio.Artikel
             Me.Artikelnummer = p_Artikelnummer
         End Sub
 
+        ''' <summary>Name des Modulverteilers (der Text der ersten Beschreibung), wie PVModul.Name.</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return getBeschreibung1()
+            End Get
+        End Property
+
     End Class
 
 End Namespace
