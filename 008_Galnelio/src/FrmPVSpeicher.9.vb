@@ -99,7 +99,7 @@ Partial Public Class FrmPVSpeicher
                             lvsubItemCollection = lvi_lv_Item.SubItems
 
                             lvsubItemCollection.Add(benutzerWR.Hersteller.ToString)
-                            lvsubItemCollection.Add(benutzerWR.Modell)
+                            lvsubItemCollection.Add(benutzerWR.Bezeichnung)
 
                             lvsubItemCollection = Nothing
 
@@ -136,7 +136,7 @@ Partial Public Class FrmPVSpeicher
                         lvsubItemCollection = lvi_lv_Item.SubItems
 
                         lvsubItemCollection.Add(benutzerWR.Hersteller.ToString)
-                        lvsubItemCollection.Add(benutzerWR.Modell)
+                        lvsubItemCollection.Add(benutzerWR.Bezeichnung)
 
                         lvsubItemCollection = Nothing
 
@@ -167,7 +167,7 @@ Partial Public Class FrmPVSpeicher
                             lvsubItemCollection = lvi_lv_Item.SubItems
 
                             lvsubItemCollection.Add(melvatoWr.Hersteller.ToString)
-                            lvsubItemCollection.Add(melvatoWr.Modell)
+                            lvsubItemCollection.Add(melvatoWr.Bezeichnung)
 
                             lvsubItemCollection = Nothing
 
@@ -202,7 +202,7 @@ Partial Public Class FrmPVSpeicher
                         lvsubItemCollection = lvi_lv_Item.SubItems
 
                         lvsubItemCollection.Add(melvatoWr.Hersteller.ToString)
-                        lvsubItemCollection.Add(melvatoWr.Modell)
+                        lvsubItemCollection.Add(melvatoWr.Bezeichnung)
 
                         lvsubItemCollection = Nothing
 
