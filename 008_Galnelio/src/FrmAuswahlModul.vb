@@ -11,19 +11,19 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
         Try
             ' Any exception here, including the cast failing when the main window is not a
             ' FrmMain, switches to the settings-window branch in the Catch.
-            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.Anlagendaten, Nothing, New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
-            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.Anlagendaten, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
+            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.UserFilterPVModule1, Nothing, New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
+            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.UserFilterPVModule1, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
         Catch ex As Exception
             ' The settings window gets a FilterPVModule, where FrmMain gets Nothing.
-            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.Anlagendaten, New FilterPVModule(), New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
-            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.Anlagendaten, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.UserFilterPVModule1, New FilterPVModule(), New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.UserFilterPVModule1, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
             ' OK is hidden only when attached to the settings window.
             Me.buFrmBaseOk.Visible = False
         End Try
 
         ' The selector stays hidden, but it still supplies the module list and selection through
         ' the delegates and shows the count.
-        Me.Anlagendaten.Visible = False
+        Me.UserFilterPVModule1.Visible = False
         Me.buFrmBaseApply.Visible = False
 
         Me.Location = New Drawing.Point(439, 450)
@@ -70,7 +70,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             End If
 
             ' A missing list fails here and ends up in the warning below.
-            Me.Anlagendaten.labelAnzahl.Text = CStr(PVModulList.Count)
+            Me.UserFilterPVModule1.lblAnzahlModule.Text = CStr(PVModulList.Count)
 
             AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
             AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
