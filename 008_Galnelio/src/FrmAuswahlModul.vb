@@ -157,7 +157,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             Me.textKurzbeschreibung.Text = pvm.Kurzbeschreibung.ToString
 
             'Hersteller-Modell-Bezeichnung
-            Me.textHerstellermodellBezeichnung.Text = pvm.Modell.ToString
+            Me.textHerstellermodellBezeichnung.Text = pvm.Typ.ToString
 
             'Name des Modulherstellers
             Me.textModulhersteller.Text = pvm.Hersteller.ToString
@@ -185,7 +185,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Modulfläche
-            Me.textModulflaeche.Text = pvm.Flaeche.ToM2String _
+            Me.textModulflaeche.Text = pvm.Flaeche_m2.ToM2String _
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Modulbreite
@@ -193,10 +193,10 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Leistung pro qm bei Einbruch
-            If pvm.Flaeche > 0 Then
+            If pvm.Flaeche_m2 > 0 Then
                 ' Power per area, for example 250 over 1.6 gives 156.25 before formatting; the
                 ' Flaeche check avoids dividing by a zero area.
-                Me.textLeistungProQMEinbruch.Text = (pvm.Nennleistung / pvm.Flaeche).
+                Me.textLeistungProQMEinbruch.Text = (pvm.Nennleistung / pvm.Flaeche_m2).
                 ToWpM_Quadrat_String(Enums.Praefix.k, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
             Else
                 Me.textLeistungProQMEinbruch.Text = _
