@@ -167,7 +167,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             Me.textModultyp.Text = pvm.Zelltyp.ToString
 
             'Steckertyp
-            Me.textSteckertyp.Text = pvm.Steckertyp.ToString
+            Me.textSteckertyp.Text = pvm.Anschluss.ToString
 
             'Nennleistung
             Me.textNennleistung.Text = pvm.Nennleistung.ToWpString _
@@ -208,7 +208,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Fertigungsart
-            Me.textFertigungsart.Text = pvm.Zelltypen.ToString
+            Me.textFertigungsart.Text = pvm.Technologie.ToString
 
 
             'Einspeisevergütung
