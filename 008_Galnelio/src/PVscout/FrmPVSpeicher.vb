@@ -81,7 +81,7 @@ Partial Public Class FrmPVSpeicher
     End Sub
 
     Private Sub cbBeachteMaxStrangSpannung_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.tb_MaxStrangspannung.Enabled = Me.cb_BeachteMaxStrangspannung.Checked
+        Me.tb_MaxStrangspannung.Enabled = Me.cbBeachteMaxStrangSpannung.Checked
         If Not Me.tb_MaxStrangspannung.Enabled Then
             ' A disabled limit is stored as 0.
             Me.tb_MaxStrangspannung.SetValue(0)
@@ -91,7 +91,7 @@ Partial Public Class FrmPVSpeicher
 
 
     Private Sub cbBeachteMaxStrangstrom_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.tb_MaxStrangStrom.Enabled = Me.cb_BeachteMaxStrangstrom.Checked
+        Me.tb_MaxStrangStrom.Enabled = Me.cbBeachteMaxStrangstrom.Checked
         If Not Me.tb_MaxStrangStrom.Enabled Then
             Me.tb_MaxStrangStrom.SetValue(0)
         End If
@@ -133,10 +133,10 @@ Partial Public Class FrmPVSpeicher
         ' Object.Equals compares the boxed selected value and tolerates Nothing.
         If Object.Equals(Me.comboSystemArt.SelectedValue, PVSpeicherBerechnungssystem.AC_SYSTEM) Then
             ' For AC systems the string voltage limit is switched off before its box is locked.
-            Me.cb_BeachteMaxStrangspannung.Checked = False
-            Me.cb_BeachteMaxStrangspannung.Enabled = False
+            Me.cbBeachteMaxStrangSpannung.Checked = False
+            Me.cbBeachteMaxStrangSpannung.Enabled = False
         Else
-            Me.cb_BeachteMaxStrangspannung.Enabled = True
+            Me.cbBeachteMaxStrangSpannung.Enabled = True
         End If
     End Sub
 
