@@ -120,15 +120,15 @@ Partial Public Class FrmPVModule
             Next
         End If
 
-        pfad = getTempPath()
+        pfad = Path.GetTempPath()
 
         dialog = New SaveFileDialog
         info = New FileInfo(pfad)
 
-        If Not Directory.Exists(getTempPath()) Then
-            Directory.CreateDirectory(getTempPath())
+        If Not Directory.Exists(Path.GetTempPath()) Then
+            Directory.CreateDirectory(Path.GetTempPath())
         End If
-        startPfad = getTempPath()
+        startPfad = Path.GetTempPath()
 
         dialog.Filter = m_toString(81078)
         dialog.InitialDirectory = startPfad
@@ -165,12 +165,12 @@ Partial Public Class FrmPVModule
 
         import = New List(Of PVModul)
 
-        If Not Directory.Exists(getTempPath()) Then
-            Directory.CreateDirectory(getTempPath())
+        If Not Directory.Exists(Path.GetTempPath()) Then
+            Directory.CreateDirectory(Path.GetTempPath())
         End If
 
         dialog = New OpenFileDialog
-        dialog.InitialDirectory = getTempPath()
+        dialog.InitialDirectory = Path.GetTempPath()
         dialog.Title = m_toString(75630)
         If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
 
