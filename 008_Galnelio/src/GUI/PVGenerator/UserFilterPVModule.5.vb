@@ -63,7 +63,7 @@ Partial Public Class UserFilterPVModule
             ' The lookup runs only with a selection in a non-empty list. Otherwise the event below
             ' is raised with a Nothing filter.
             If Me.comboFilterWaehlen.SelectedIndex <> -1 AndAlso Me.comboFilterWaehlen.Items.Count > 0 Then
-                p_filter = CType(m_GespeicherteFilter.Item(getGewaehltenFilterNamen()), FilterPVModule)
+                p_filter = CType(m_GespeicherteFilter.getFilter(getGewaehltenFilterNamen()), FilterPVModule)
             End If
         Else
             p_filter = getFilterVonGUI()
@@ -81,7 +81,7 @@ Partial Public Class UserFilterPVModule
         If Not Me.comboFilterWaehlen.SelectedIndex = -1 Then
             Dim p_filter As FilterPVModule
 
-            p_filter = CType(m_GespeicherteFilter.Item(Me.comboFilterWaehlen.SelectedItem.ToString), FilterPVModule)
+            p_filter = CType(m_GespeicherteFilter.getFilter(Me.comboFilterWaehlen.SelectedItem.ToString), FilterPVModule)
             If ModPVscout.g_SettingsApplication.FilterAutomatischAnwenden OrElse CbArtdesFilters.Checked Then
                 RaiseEvent FilterPVModuleVorsotieren(Me, p_filter)
             End If
@@ -138,7 +138,7 @@ Partial Public Class UserFilterPVModule
         p_filter = Nothing
         If CbArtdesFilters.Checked Then
             If Me.comboFilterWaehlen.SelectedIndex <> -1 AndAlso Me.comboFilterWaehlen.Items.Count > 0 Then
-                p_filter = CType(m_GespeicherteFilter.Item(getGewaehltenFilterNamen()), FilterPVModule)
+                p_filter = CType(m_GespeicherteFilter.getFilter(getGewaehltenFilterNamen()), FilterPVModule)
             End If
         Else
             p_filter = getFilterVonGUI()
@@ -211,7 +211,7 @@ Partial Public Class UserFilterPVModule
         If Me.comboFilterWaehlen.SelectedIndex <> -1 Then
             Dim p_filter As FilterPVModule
 
-            p_filter = CType(m_GespeicherteFilter.Item(Me.comboFilterWaehlen.SelectedItem.ToString), FilterPVModule)
+            p_filter = CType(m_GespeicherteFilter.getFilter(Me.comboFilterWaehlen.SelectedItem.ToString), FilterPVModule)
             RaiseEvent FilterPVModuleVorsotieren(Me, p_filter)
             RaiseEvent FilterPVModuleEinstellungenHolen(Me, p_filter, AddressOf schreibeWerteAufGui)
         End If
