@@ -107,14 +107,14 @@ Partial Public Class UserFilterPVModule
         ' Throws InvalidCastException unless the argument is a PVModul array, despite the Object
         ' parameter.
         For Each aktuellesObj As Galnelio.Artikel.PVModul In DirectCast(arrPVModule, Galnelio.Artikel.PVModul())
-            If aktuellesObj.Rahmenart IsNot Nothing Then
+            If aktuellesObj.Rahmen IsNot Nothing Then
                 ' Duplicates are judged by List.Contains, that is by the frame's Equals. The first
                 ' occurrence is kept, in module order.
-                If (Not ListeModulrahmen.Contains(aktuellesObj.Rahmenart)) Then
+                If (Not ListeModulrahmen.Contains(aktuellesObj.Rahmen)) Then
                     ' Frames without a Bezeichnung are left out, as well as modules without a
                     ' frame.
-                    If Not String.IsNullOrEmpty(aktuellesObj.Rahmenart.Bezeichnung) Then
-                        ListeModulrahmen.Add(aktuellesObj.Rahmenart)
+                    If Not String.IsNullOrEmpty(aktuellesObj.Rahmen.Bezeichnung) Then
+                        ListeModulrahmen.Add(aktuellesObj.Rahmen)
                     End If
                 End If
             End If
