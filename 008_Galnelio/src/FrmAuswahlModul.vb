@@ -11,19 +11,19 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
         Try
             ' Any exception here, including the cast failing when the main window is not a
             ' FrmMain, switches to the settings-window branch in the Catch.
-            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.Anlagendaten, Nothing, New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
-            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.Anlagendaten, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
+            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.UserFilterPVModule1, Nothing, New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
+            CType(Me.getMainWindow(), FrmMain).duplicateSelektor(Me.UserFilterPVModule1, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
         Catch ex As Exception
             ' The settings window gets a FilterPVModule, where FrmMain gets Nothing.
-            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.Anlagendaten, New FilterPVModule(), New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
-            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.Anlagendaten, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.UserFilterPVModule1, New FilterPVModule(), New UserAuswahlModul.schreibeWerte(AddressOf schreibeWerteHerstellerAufGui))
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).duplicateSelektor(Me.UserFilterPVModule1, New UserAuswahlModul.selektierePVModul(AddressOf selektiereWerteHerstellerAufGui))
             ' OK is hidden only when attached to the settings window.
             Me.buFrmBaseOk.Visible = False
         End Try
 
         ' The selector stays hidden, but it still supplies the module list and selection through
         ' the delegates and shows the count.
-        Me.Anlagendaten.Visible = False
+        Me.UserFilterPVModule1.Visible = False
         Me.buFrmBaseApply.Visible = False
 
         Me.Location = New Drawing.Point(439, 450)
@@ -70,7 +70,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             End If
 
             ' A missing list fails here and ends up in the warning below.
-            Me.Anlagendaten.labelAnzahl.Text = CStr(PVModulList.Count)
+            Me.UserFilterPVModule1.lblAnzahlModule.Text = CStr(PVModulList.Count)
 
             AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
             AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
@@ -157,7 +157,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             Me.textKurzbeschreibung.Text = pvm.Kurzbeschreibung.ToString
 
             'Hersteller-Modell-Bezeichnung
-            Me.textHerstellermodellBezeichnung.Text = pvm.Modell.ToString
+            Me.textHerstellermodellBezeichnung.Text = pvm.Typ.ToString
 
             'Name des Modulherstellers
             Me.textModulhersteller.Text = pvm.Hersteller.ToString
@@ -167,7 +167,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             Me.textModultyp.Text = pvm.Zelltyp.ToString
 
             'Steckertyp
-            Me.textSteckertyp.Text = pvm.Steckertyp.ToString
+            Me.textSteckertyp.Text = pvm.Anschluss.ToString
 
             'Nennleistung
             Me.textNennleistung.Text = pvm.Nennleistung.ToWpString _
@@ -185,7 +185,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Modulfläche
-            Me.textModulflaeche.Text = pvm.Flaeche.ToM2String _
+            Me.textModulflaeche.Text = pvm.Flaeche_m2.ToM2String _
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Modulbreite
@@ -193,10 +193,10 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Leistung pro qm bei Einbruch
-            If pvm.Flaeche > 0 Then
+            If pvm.Flaeche_m2 > 0 Then
                 ' Power per area, for example 250 over 1.6 gives 156.25 before formatting; the
                 ' Flaeche check avoids dividing by a zero area.
-                Me.textLeistungProQMEinbruch.Text = (pvm.Nennleistung / pvm.Flaeche).
+                Me.textLeistungProQMEinbruch.Text = (pvm.Nennleistung / pvm.Flaeche_m2).
                 ToWpM_Quadrat_String(Enums.Praefix.k, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
             Else
                 Me.textLeistungProQMEinbruch.Text = _
@@ -208,7 +208,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Fertigungsart
-            Me.textFertigungsart.Text = pvm.Zelltypen.ToString
+            Me.textFertigungsart.Text = pvm.Technologie.ToString
 
 
             'Einspeisevergütung
