@@ -15,11 +15,11 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 
         If RandAbstaendeBerechnen(p_Einheit, p_Einheit.RandEinheitLinks, p_BereichVorgabe) Then
             For Each Modul In p_Einheit.PV_Module
-                BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
         ElseIf RandAbstaendeBerechnen(p_Einheit, p_Einheit.RandEinheitRechts, p_BereichVorgabe) Then
             For Each Modul In p_Einheit.PV_Module
-                BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
         End If
 
@@ -27,32 +27,32 @@ Partial Public Class TRICFduoOstWestAufstaenderung
         ' edges mark only this unit's panels.
         If RandAbstaendeBerechnen(p_Einheit, p_Einheit.RandEinheitOben, p_BereichVorgabe) Then
             For Each Modul In p_Einheit.PV_Module
-                BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
             If p_Einheit.hatRechtenNachbar Then
                 For Each Modul In CType(p_Einheit.RechterNachbar, BasisEinheit).PV_Module
-                    BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                    BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
             If p_Einheit.hatLinkenNachbar Then
                 For Each Modul In CType(p_Einheit.LinkerNachbar, BasisEinheit).PV_Module
-                    BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                    BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
         End If
 
         If RandAbstaendeBerechnen(p_Einheit, p_Einheit.RandEinheitUnten, p_BereichVorgabe) Then
             For Each Modul In p_Einheit.PV_Module
-                BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
             Next
             If p_Einheit.hatRechtenNachbar Then
                 For Each Modul In CType(p_Einheit.RechterNachbar, BasisEinheit).PV_Module
-                    BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                    BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
             If p_Einheit.hatLinkenNachbar Then
                 For Each Modul In CType(p_Einheit.LinkerNachbar, BasisEinheit).PV_Module
-                    BereichInModulSetzen(Modul._interneIdentifikation, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                    BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                 Next
             End If
         End If
@@ -61,7 +61,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 
     Private Sub BereichInModulSetzen(ByVal p_ModulID As Integer, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
         ' Every panel carrying this internal ID is marked. An ID with no match changes nothing.
-        For Each Modul In PvModule.Where(Function(x) x._interneIdentifikation = p_ModulID).Select(Function(x) x).ToList()
+        For Each Modul In PvModule.Where(Function(x) x.ID = p_ModulID).Select(Function(x) x).ToList()
             ' Panels that are not PVModulTRICF are left untouched.
             Dim module_ = TryCast(Modul, Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
             If module_ IsNot Nothing Then module_.BereichSetzen(p_Bereich)
