@@ -80,9 +80,9 @@ Partial Public Class StatischesModulfeldGarleren
                         Dim rect_links As New RectangleF(CSng(linker_sparren.Links / 10), CSng(kvp.Key), 10, 10)
                         Dim region_links As Region = Me.RoofElemente.Region
 
-                        ' The start moves to the rafter's left edge only when liegtInRegion
+                        ' The start moves to the rafter's left edge only when IsRegionInRegion
                         ' reports the 10 by 10 probe there as not in the region.
-                        If Not Me.RoofElemente.liegtInRegion(rect_links, region_links) Then
+                        If Not Me.RoofElemente.IsRegionInRegion(New Region(rect_links), region_links) Then
                             lattung.Start = linker_sparren.Links / 10
                         End If
                     End If
@@ -93,7 +93,7 @@ Partial Public Class StatischesModulfeldGarleren
                         Dim rect_rechts As New RectangleF(CSng(rechter_sparren.Rechts / 10 - 10), CSng(kvp.Key), 10, 10)
                         Dim region_rechts As Region = Me.RoofElemente.Region
 
-                        If Not Me.RoofElemente.liegtInRegion(rect_rechts, region_rechts) Then
+                        If Not Me.RoofElemente.IsRegionInRegion(New Region(rect_rechts), region_rechts) Then
                             lattung.Ende = rechter_sparren.Rechts / 10
                         End If
                     End If
