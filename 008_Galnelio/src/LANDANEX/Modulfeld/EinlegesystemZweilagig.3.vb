@@ -102,7 +102,7 @@ Partial Public Class EinlegesystemZweilagig
                 ' for the whole group.
                 If Not kp(0).isLeftmodul Then
                     ' Dachkonstruktion an der linken Seite finden
-                    neueSeg1Kon = getDachkonstruktionAm(kp(0).Left_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    neueSeg1Kon = getDachkonstruktionLautPos(kp(0).Left_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg1Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -124,7 +124,7 @@ Partial Public Class EinlegesystemZweilagig
                 End If
                 If Not kp(0).isRightModul Then
                     ' Dachkonstruktion an der rechten Seite finden
-                    neueSeg2Kon = getDachkonstruktionAm(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
@@ -151,7 +151,7 @@ Partial Public Class EinlegesystemZweilagig
                 End If
             ElseIf Not getHorizontal AndAlso Not getSegment Then
                 If Not kp(0).isTopModul Then
-                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).Top_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Top_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     'Schienen verlängern
                     If neueSeg1Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -167,7 +167,7 @@ Partial Public Class EinlegesystemZweilagig
                     End If
                 End If
                 If Not kp(0).isBottomModul Then
-                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionAm(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
 

@@ -73,8 +73,8 @@ Partial Public Class StatischesModulfeldGarleren
 
                     sparren_liste.Sort(New SparrenSorterVonLinksNachRechts())
 
-                    Dim linker_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(lattung.Start / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
-                    Dim rechter_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(lattung.Ende / 10), False, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
+                    Dim linker_sparren As Dachkonstruktion = getDachkonstruktionLautPos(CSng(lattung.Start / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
+                    Dim rechter_sparren As Dachkonstruktion = getDachkonstruktionLautPos(CSng(lattung.Ende / 10), False, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
 
                     If linker_sparren IsNot Nothing Then
                         Dim rect_links As New RectangleF(CSng(linker_sparren.Links / 10), CSng(kvp.Key), 10, 10)
@@ -176,8 +176,8 @@ Partial Public Class StatischesModulfeldGarleren
 
                 sparren.Sort(New SparrenSorterVonLinksNachRechts())
 
-                Dim linker_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(x_links / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
-                Dim rechter_sparren As Dachkonstruktion = getNächstgelegenenSparren(CSng(x_rechts / 10), False, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
+                Dim linker_sparren As Dachkonstruktion = getDachkonstruktionLautPos(CSng(x_links / 10), True, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
+                Dim rechter_sparren As Dachkonstruktion = getDachkonstruktionLautPos(CSng(x_rechts / 10), False, True, Galnelio.Typ.Dachkonstruktion.SPARRENDACH)
 
                 If linker_sparren IsNot Nothing Then
                     x_links = linker_sparren.Links / 10
