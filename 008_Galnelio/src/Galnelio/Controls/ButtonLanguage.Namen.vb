@@ -79,6 +79,23 @@ Namespace Galnelio.Controls
         Public Property SelectedBackgroundImage As System.Drawing.Image
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property SelectedImage As System.Drawing.Image
+
+        ''' <summary>Ob der Fokusrahmen gezeichnet wird, wie FocusBorder.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DrawFocusRectangle As Boolean
+            Get
+                Return Me.FocusBorder
+            End Get
+            Set(ByVal value As Boolean)
+                Me.FocusBorder = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowTranslation As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property PressedBackgroundImage As System.Drawing.Image
 
         <System.ComponentModel.Browsable(False)> _

@@ -24,6 +24,14 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der gewählte Eintrag als ComboBoxItemLanguage (Nothing, wenn keiner gewählt ist).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public ReadOnly Property SelectedComboBoxItemLanguage As ComboBoxItemLanguage
+            Get
+                Return TryCast(Me.SelectedItem, ComboBoxItemLanguage)
+            End Get
+        End Property
+
         ''' <summary>Der gewählte Eintrag.</summary>
         Public Function getActualValue() As Object
             Return Me.SelectedItem

@@ -243,6 +243,38 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property ValueHighlighted As Boolean
 
+        ''' <summary>
+        ''' Rahmen um das Wertfeld.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueBorder As Boolean
+            Get
+                Return Me.labValue.BorderStyle <> BorderStyle.None
+            End Get
+            Set(ByVal value As Boolean)
+                Me.labValue.BorderStyle = If(value, BorderStyle.FixedSingle, BorderStyle.None)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Rahmen um das Einheitenfeld.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitBorder As Boolean
+            Get
+                Return Me.labUnit.BorderStyle <> BorderStyle.None
+            End Get
+            Set(ByVal value As Boolean)
+                Me.labUnit.BorderStyle = If(value, BorderStyle.FixedSingle, BorderStyle.None)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Name des Formats des Werts, wie ihn die Designer setzen.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextValueFormat As String
+
     End Class
 
 End Namespace

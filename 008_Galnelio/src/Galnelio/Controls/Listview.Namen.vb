@@ -77,6 +77,11 @@ Namespace Galnelio.Controls
             Return Me.GetEmbeddedControl(p_name)
         End Function
 
+        ''' <summary>Das eingebettete Steuerelement dieses Namens, wie GetEmbeddedControl.</summary>
+        Public Function getControlFromName(ByVal p_name As String) As EmbeddedControl
+            Return Me.GetEmbeddedControl(p_name)
+        End Function
+
         ''' <summary>
         ''' Leert die Liste, wie Clear.
         ''' </summary>

@@ -57,6 +57,36 @@ Namespace Galnelio.Controls
         End Property
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property TextDescription As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        ''' <summary>Ob der Wert bearbeitet werden darf (das Gegenteil von ReadOnly).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowEdit As Boolean
+            Get
+                Return Not Me.ReadOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.ReadOnly = Not value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NoBorder As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Spacing As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property RowHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property TextDesc As String
             Get
                 Return Me.TextKeyDescription
