@@ -311,6 +311,11 @@ Public Class FrmBase
 
 #Region "public Methoden"
 
+    ''' <summary>Der Text zur Textnummer, wie ModLanguage.getLanguageStringStatic.</summary>
+    Public Function getLanguageString(ByVal p_Nummer As Integer) As String
+        Return ModLanguage.getLanguageStringStatic(p_Nummer)
+    End Function
+
     Public Function getButtonBarHeight_px() As Integer
         Dim pHight As Integer = buFrmBaseClose.Height
         Dim pBorderY As Integer = Me.Height - Me.pHeader.Height

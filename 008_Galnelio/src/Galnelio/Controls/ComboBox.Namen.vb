@@ -24,6 +24,19 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property BorderColor As System.Drawing.Color
+
+        ''' <summary>Trägt einen Eintrag in die Liste ein, wie Items.Add.</summary>
+        Public Function addItem(ByVal p_item As Object) As Integer
+            Return Me.Items.Add(p_item)
+        End Function
+
+        ''' <summary>Nimmt einen Eintrag aus der Liste, wie Items.Remove.</summary>
+        Public Sub removeItem(ByVal p_item As Object)
+            Me.Items.Remove(p_item)
+        End Sub
+
         ''' <summary>Der gewählte Eintrag (die Daten der gewählten Zeile).</summary>
         Public Function GetData() As Object
             Return Me.SelectedItem

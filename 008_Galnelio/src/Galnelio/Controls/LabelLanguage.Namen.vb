@@ -18,6 +18,31 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextDefault As String
 
+        ''' <summary>Der Vorgabetext, wie TextDefault.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DefaultText As String
+            Get
+                Return Me.TextDefault
+            End Get
+            Set(ByVal value As String)
+                Me.TextDefault = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextDeutsch As String
+
+        ''' <summary>Der angezeigte Text, wie Text.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As String
+            Get
+                Return Me.Text
+            End Get
+            Set(ByVal value As String)
+                Me.Text = value
+            End Set
+        End Property
+
         <System.ComponentModel.Browsable(False)> _
         Public Property TextID As String
             Get

@@ -50,6 +50,16 @@ Namespace Galnelio.Controls.Navigation
             End Set
         End Property
 
+        ''' <summary>Die ID der aktiven Karte, wie SelectedID.</summary>
+        Public Property AktiveRegisterkarte As String
+            Get
+                Return Me.SelectedID
+            End Get
+            Set(ByVal value As String)
+                Me.SelectedID = value
+            End Set
+        End Property
+
         ''' <summary>Die erste gezeichnete Karte (Blättern bei zu vielen Karten).</summary>
         Public Property StartIndex As Integer
             Get
