@@ -275,6 +275,15 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextValueFormat As String
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextFormat As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextSeparator As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoAlign As Boolean
+
     End Class
 
 End Namespace

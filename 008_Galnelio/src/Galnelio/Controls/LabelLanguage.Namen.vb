@@ -32,6 +32,11 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextDeutsch As String
 
+        ''' <summary>Setzt den angezeigten Text.</summary>
+        Public Sub setText(ByVal p_text As String)
+            Me.Text = p_text
+        End Sub
+
         ''' <summary>Der angezeigte Text, wie Text.</summary>
         <System.ComponentModel.Browsable(False)> _
         Public Property Value As String

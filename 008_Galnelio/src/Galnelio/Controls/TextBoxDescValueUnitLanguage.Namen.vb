@@ -80,6 +80,17 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property NoBorder As Boolean
 
+        ''' <summary>Der Text im Wertfeld, wie TextValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueString As String
+            Get
+                Return Me.TextValue
+            End Get
+            Set(ByVal value As String)
+                Me.TextValue = value
+            End Set
+        End Property
+
         <System.ComponentModel.Browsable(False)> _
         Public Property Spacing As Integer
 
