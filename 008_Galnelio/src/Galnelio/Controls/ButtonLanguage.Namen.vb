@@ -95,6 +95,31 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property AllowTranslation As Boolean
 
+        ''' <summary>Das Bild im Grundzustand, wie Image.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PictureStandard As System.Drawing.Image
+            Get
+                Return Me.Image
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.Image = value
+            End Set
+        End Property
+
+        ''' <summary>Das Bild im Grundzustand, wie Image.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NormalImage As System.Drawing.Image
+            Get
+                Return Me.Image
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.Image = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property EnableHoverImages As Boolean
+
         <System.ComponentModel.Browsable(False)> _
         Public Property PressedBackgroundImage As System.Drawing.Image
 

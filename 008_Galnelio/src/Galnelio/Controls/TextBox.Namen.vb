@@ -4,6 +4,22 @@ Namespace Galnelio.Controls
 
         Private m_ToolTip As System.Windows.Forms.ToolTip
 
+        ''' <summary>
+        ''' Der Text des Felds als Zahl (ein Text, der keine Zahl ist, gilt als 0), wie
+        ''' TextBoxDescValueUnitLanguage.Value.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As Decimal
+            Get
+                Dim zahl As Decimal
+                Decimal.TryParse(Trim(Me.Text), zahl)
+                Return zahl
+            End Get
+            Set(ByVal value As Decimal)
+                Me.Text = value.ToString()
+            End Set
+        End Property
+
         ''' <summary>Zeigt p_text als Tooltip des Felds.</summary>
         Public Sub setToolTip(ByVal p_text As String)
             If m_ToolTip Is Nothing Then
