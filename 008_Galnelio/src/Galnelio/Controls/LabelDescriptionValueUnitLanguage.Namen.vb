@@ -284,6 +284,68 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property AutoAlign As Boolean
 
+        ''' <summary>Die Beschriftung der Beschreibung, wie LabelDesc.</summary>
+        Public ReadOnly Property LabelDescription As LabelLanguage
+            Get
+                Return Me.labDescription
+            End Get
+        End Property
+
+        ''' <summary>Hintergrund des Wertfelds.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueBackColor As System.Drawing.Color
+            Get
+                Return Me.labValue.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labValue.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund des Einheitenfelds.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitBackColor As System.Drawing.Color
+            Get
+                Return Me.labUnit.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labUnit.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionBackColor As System.Drawing.Color
+            Get
+                Return Me.labDescription.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDescription.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Schriftfarbe der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionForeColor As System.Drawing.Color
+            Get
+                Return Me.labDescription.ForeColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDescription.ForeColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund des ganzen Steuerelements.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBackColor As System.Drawing.Color
+            Get
+                Return Me.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.BackColor = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace
