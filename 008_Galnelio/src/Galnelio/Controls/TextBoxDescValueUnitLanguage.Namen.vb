@@ -97,6 +97,97 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property RowHeight As Integer
 
+        ''' <summary>Die Beschreibung, wie TextDesc.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionText As String
+            Get
+                Return Me.TextDesc
+            End Get
+            Set(ByVal value As String)
+                Me.TextDesc = value
+            End Set
+        End Property
+
+        ''' <summary>Der Text im Wertfeld, wie TextValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueText As String
+            Get
+                Return Me.TextValue
+            End Get
+            Set(ByVal value As String)
+                Me.TextValue = value
+            End Set
+        End Property
+
+        ''' <summary>Abstand der Beschreibung, wie AbstandDesc.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AbstandDescription As Integer
+            Get
+                Return Me.AbstandDesc
+            End Get
+            Set(ByVal value As Integer)
+                Me.AbstandDesc = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionBackColor As System.Drawing.Color
+            Get
+                Return Me.labDesc.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDesc.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Schriftfarbe der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionForeColor As System.Drawing.Color
+            Get
+                Return Me.labDesc.ForeColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDesc.ForeColor = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueOnly As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property WordWrap As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueAlignRight As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextToolTip As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBoxHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Increment As Decimal
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoAlign As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowTranslation As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property FrameColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UserEnteredValue As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LocationValue As System.Drawing.Point
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionLanguageText As String
+
         <System.ComponentModel.Browsable(False)> _
         Public Property TextDesc As String
             Get
