@@ -29,6 +29,30 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextDefault As String
 
+        ''' <summary>Der Vorgabetext, wie TextDefault.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DefaultText As String
+            Get
+                Return Me.TextDefault
+            End Get
+            Set(ByVal value As String)
+                Me.TextDefault = value
+            End Set
+        End Property
+
+        ''' <summary>Ob das Kästchen angehakt ist, wie Checked.</summary>
+        Public ReadOnly Property isChecked As Boolean
+            Get
+                Return Me.Checked
+            End Get
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property WordWrap As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As Object
+
         <System.ComponentModel.Browsable(False)> _
         Public Property Resourcetext As String
 
