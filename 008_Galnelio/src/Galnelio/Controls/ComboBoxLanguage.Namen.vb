@@ -24,6 +24,16 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der gewählte Eintrag als Wert der Aufzählung T (die Liste trägt deren Werte ein).</summary>
+        Public Function getENUMValue(Of T)() As T
+            Return CType(Me.SelectedItem, T)
+        End Function
+
+        ''' <summary>Wählt den Eintrag p_item.</summary>
+        Public Sub selectItem(ByVal p_item As Object)
+            Me.SelectedItem = p_item
+        End Sub
+
         ''' <summary>Der gewählte Eintrag als ComboBoxItemLanguage (Nothing, wenn keiner gewählt ist).</summary>
         <System.ComponentModel.Browsable(False)> _
         Public ReadOnly Property SelectedComboBoxItemLanguage As ComboBoxItemLanguage

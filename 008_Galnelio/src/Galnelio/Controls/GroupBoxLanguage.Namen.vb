@@ -28,6 +28,18 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextLanguage As String
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Title As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TitleColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TitleImage As System.Drawing.Image
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Value As String
+
     End Class
 
 End Namespace
