@@ -120,6 +120,17 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property EnableHoverImages As Boolean
 
+        ''' <summary>Das Bild unter der Maus, wie RolloverImage.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property OverImage As System.Drawing.Image
+            Get
+                Return Me.RolloverImage
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.RolloverImage = value
+            End Set
+        End Property
+
         <System.ComponentModel.Browsable(False)> _
         Public Property PressedBackgroundImage As System.Drawing.Image
 

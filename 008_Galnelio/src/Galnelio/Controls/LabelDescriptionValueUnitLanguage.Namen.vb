@@ -281,6 +281,60 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextSeparator As String
 
+        ''' <summary>Der Textschlüssel der Beschreibung, wie TextKeyDescription.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionKey As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        ''' <summary>Der Textschlüssel der Einheit, wie TextKeyUnit.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitKey As String
+            Get
+                Return Me.TextKeyUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyUnit = value
+            End Set
+        End Property
+
+        ''' <summary>Der Textschlüssel der Einheit, wie TextKeyUnit.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Einheit As String
+            Get
+                Return Me.TextKeyUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyUnit = value
+            End Set
+        End Property
+
+        ''' <summary>Name des Formats des Werts, wie TextValueFormat.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueFormat As String
+            Get
+                Return Me.TextValueFormat
+            End Get
+            Set(ByVal value As String)
+                Me.TextValueFormat = value
+            End Set
+        End Property
+
+        ''' <summary>Das Feld des Werts, wie LabelValue.</summary>
+        Public ReadOnly Property TextFeld As Galnelio.Controls.LabelMaskedLanguage
+            Get
+                Return Me.labValue
+            End Get
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextUnitLanguageTag As String
+
         <System.ComponentModel.Browsable(False)> _
         Public Property AutoAlign As Boolean
 

@@ -32,6 +32,12 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextDeutsch As String
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguageText As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ToolTipLanguageText As String
+
         ''' <summary>Setzt den angezeigten Text.</summary>
         Public Sub setText(ByVal p_text As String)
             Me.Text = p_text
