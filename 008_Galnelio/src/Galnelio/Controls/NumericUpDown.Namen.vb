@@ -9,6 +9,17 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property BorderColor As System.Drawing.Color
 
+        ''' <summary>Die Ausrichtung des Werts, wie TextAlign.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property HorizontalAlignment As System.Windows.Forms.HorizontalAlignment
+            Get
+                Return Me.TextAlign
+            End Get
+            Set(ByVal value As System.Windows.Forms.HorizontalAlignment)
+                Me.TextAlign = value
+            End Set
+        End Property
+
         ''' <summary>Editierbar ist das Gegenteil von ReadOnly.</summary>
         <System.ComponentModel.Browsable(False)> _
         Public Property Editierbar As Boolean

@@ -97,6 +97,23 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property RowHeight As Integer
 
+        ''' <summary>Die Breite des Wertfelds, wie WidthValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBoxWidth As Integer
+            Get
+                Return Me.WidthValue
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property GroupSeparator As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionAutoSize As Boolean
+
         ''' <summary>Die Beschreibung, wie TextDesc.</summary>
         <System.ComponentModel.Browsable(False)> _
         Public Property DescriptionText As String
