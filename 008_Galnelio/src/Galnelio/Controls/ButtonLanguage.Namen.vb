@@ -79,6 +79,59 @@ Namespace Galnelio.Controls
         Public Property SelectedBackgroundImage As System.Drawing.Image
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property SelectedImage As System.Drawing.Image
+
+        ''' <summary>Ob der Fokusrahmen gezeichnet wird, wie FocusBorder.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DrawFocusRectangle As Boolean
+            Get
+                Return Me.FocusBorder
+            End Get
+            Set(ByVal value As Boolean)
+                Me.FocusBorder = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowTranslation As Boolean
+
+        ''' <summary>Das Bild im Grundzustand, wie Image.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PictureStandard As System.Drawing.Image
+            Get
+                Return Me.Image
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.Image = value
+            End Set
+        End Property
+
+        ''' <summary>Das Bild im Grundzustand, wie Image.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NormalImage As System.Drawing.Image
+            Get
+                Return Me.Image
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.Image = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property EnableHoverImages As Boolean
+
+        ''' <summary>Das Bild unter der Maus, wie RolloverImage.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property OverImage As System.Drawing.Image
+            Get
+                Return Me.RolloverImage
+            End Get
+            Set(ByVal value As System.Drawing.Image)
+                Me.RolloverImage = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property PressedBackgroundImage As System.Drawing.Image
 
         <System.ComponentModel.Browsable(False)> _

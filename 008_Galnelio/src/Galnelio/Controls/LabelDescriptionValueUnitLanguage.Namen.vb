@@ -243,6 +243,163 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property ValueHighlighted As Boolean
 
+        ''' <summary>
+        ''' Rahmen um das Wertfeld.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueBorder As Boolean
+            Get
+                Return Me.labValue.BorderStyle <> BorderStyle.None
+            End Get
+            Set(ByVal value As Boolean)
+                Me.labValue.BorderStyle = If(value, BorderStyle.FixedSingle, BorderStyle.None)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Rahmen um das Einheitenfeld.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitBorder As Boolean
+            Get
+                Return Me.labUnit.BorderStyle <> BorderStyle.None
+            End Get
+            Set(ByVal value As Boolean)
+                Me.labUnit.BorderStyle = If(value, BorderStyle.FixedSingle, BorderStyle.None)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Name des Formats des Werts, wie ihn die Designer setzen.
+        ''' </summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextValueFormat As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextFormat As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextSeparator As String
+
+        ''' <summary>Der Textschlüssel der Beschreibung, wie TextKeyDescription.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionKey As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        ''' <summary>Der Textschlüssel der Einheit, wie TextKeyUnit.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitKey As String
+            Get
+                Return Me.TextKeyUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyUnit = value
+            End Set
+        End Property
+
+        ''' <summary>Der Textschlüssel der Einheit, wie TextKeyUnit.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Einheit As String
+            Get
+                Return Me.TextKeyUnit
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyUnit = value
+            End Set
+        End Property
+
+        ''' <summary>Name des Formats des Werts, wie TextValueFormat.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueFormat As String
+            Get
+                Return Me.TextValueFormat
+            End Get
+            Set(ByVal value As String)
+                Me.TextValueFormat = value
+            End Set
+        End Property
+
+        ''' <summary>Das Feld des Werts, wie LabelValue.</summary>
+        Public ReadOnly Property TextFeld As Galnelio.Controls.LabelMaskedLanguage
+            Get
+                Return Me.labValue
+            End Get
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextUnitLanguageTag As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoAlign As Boolean
+
+        ''' <summary>Die Beschriftung der Beschreibung, wie LabelDesc.</summary>
+        Public ReadOnly Property LabelDescription As LabelLanguage
+            Get
+                Return Me.labDescription
+            End Get
+        End Property
+
+        ''' <summary>Hintergrund des Wertfelds.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueBackColor As System.Drawing.Color
+            Get
+                Return Me.labValue.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labValue.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund des Einheitenfelds.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UnitBackColor As System.Drawing.Color
+            Get
+                Return Me.labUnit.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labUnit.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionBackColor As System.Drawing.Color
+            Get
+                Return Me.labDescription.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDescription.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Schriftfarbe der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionForeColor As System.Drawing.Color
+            Get
+                Return Me.labDescription.ForeColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDescription.ForeColor = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund des ganzen Steuerelements.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBackColor As System.Drawing.Color
+            Get
+                Return Me.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.BackColor = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

@@ -57,6 +57,155 @@ Namespace Galnelio.Controls
         End Property
 
         <System.ComponentModel.Browsable(False)> _
+        Public Property TextDescription As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+        ''' <summary>Ob der Wert bearbeitet werden darf (das Gegenteil von ReadOnly).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowEdit As Boolean
+            Get
+                Return Not Me.ReadOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.ReadOnly = Not value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NoBorder As Boolean
+
+        ''' <summary>Der Text im Wertfeld, wie TextValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueString As String
+            Get
+                Return Me.TextValue
+            End Get
+            Set(ByVal value As String)
+                Me.TextValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Spacing As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property RowHeight As Integer
+
+        ''' <summary>Die Breite des Wertfelds, wie WidthValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBoxWidth As Integer
+            Get
+                Return Me.WidthValue
+            End Get
+            Set(ByVal value As Integer)
+                Me.WidthValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property GroupSeparator As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionAutoSize As Boolean
+
+        ''' <summary>Die Beschreibung, wie TextDesc.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionText As String
+            Get
+                Return Me.TextDesc
+            End Get
+            Set(ByVal value As String)
+                Me.TextDesc = value
+            End Set
+        End Property
+
+        ''' <summary>Der Text im Wertfeld, wie TextValue.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueText As String
+            Get
+                Return Me.TextValue
+            End Get
+            Set(ByVal value As String)
+                Me.TextValue = value
+            End Set
+        End Property
+
+        ''' <summary>Abstand der Beschreibung, wie AbstandDesc.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AbstandDescription As Integer
+            Get
+                Return Me.AbstandDesc
+            End Get
+            Set(ByVal value As Integer)
+                Me.AbstandDesc = value
+            End Set
+        End Property
+
+        ''' <summary>Hintergrund der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionBackColor As System.Drawing.Color
+            Get
+                Return Me.labDesc.BackColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDesc.BackColor = value
+            End Set
+        End Property
+
+        ''' <summary>Schriftfarbe der Beschreibung.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionForeColor As System.Drawing.Color
+            Get
+                Return Me.labDesc.ForeColor
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                Me.labDesc.ForeColor = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueOnly As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property WordWrap As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ValueAlignRight As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextToolTip As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextBoxHeight As Integer
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Increment As Decimal
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AutoAlign As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property AllowTranslation As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property FrameColor As System.Drawing.Color
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property UserEnteredValue As Boolean
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LocationValue As System.Drawing.Point
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property DescriptionLanguageText As String
+
+        <System.ComponentModel.Browsable(False)> _
         Public Property TextDesc As String
             Get
                 Return Me.TextKeyDescription
