@@ -15,4 +15,91 @@ Partial Public Class Projekt
     ''' </summary>
     Public Property BillofMaterialsSpeicher As Galnelio.Stueckliste.BillOfMaterialsListe
 
+    ' Werte, die die Screens, die Auslegung und die Ausdrucke am Projekt setzen und lesen und die
+    ' das Projekt für sie hält.
+
+    ''' <summary>Die Performance Ratio, mit der der Wechselrichterfilter rechnet (Faktor, 0: nicht gesetzt).</summary>
+    Public Property PerformanceRatio As Decimal
+
+    ''' <summary>Die Spalten des Auftrags, wie der Wechselrichterfilter sie prüft.</summary>
+    Public Property Auftragsnummer As Integer
+    Public Property Auftragsposition As Integer
+
+    Public Property Ueberdimensionierung As Boolean
+    Public Property Stromspeicher As String
+    Public Property mit_HT_ST As Boolean
+    Public Property isBodenanlage As Boolean
+    Public Property Speicherkapazitaet As Decimal
+    Public Property AnzahlStraenge As Integer
+    Public Property SpeicherFoerderung As Boolean
+    Public Property Nulleinspeisung As Boolean
+    Public Property Stromverbrauchsdeckung As Decimal
+    Public Property Versorgungsgrad As Decimal
+
+    ''' <summary>Die Vorgaben der Speicherdimensionierung (Abweichung und WeNr in Prozent).</summary>
+    Public Property Dimensionieren As Boolean
+    Public Property Abweichung As Decimal
+    Public Property WeNr As Decimal
+
+    ''' <summary>Lade-Wirkungsgrad und Entladetiefe des Speichers in Prozent, wie die Speicherpräsentation sie liest.</summary>
+    Public m_Ladewirkungsgrad As Decimal
+    Public m_Entladetiefe As Decimal
+
+    ''' <summary>Die Vorgaben der Satellitenberechnung und der Akkuleistung (in Prozent).</summary>
+    Public Property Satellitenberechnung As Boolean
+    Public Property SatellitenAbschaltursache As Decimal
+    Public Property AkkuLeistungUebereinstimmung As Decimal
+
+    ''' <summary>Der Faktor, mit dem das Lastprofil skaliert wird.</summary>
+    Public Property Lastgangfaktor As Decimal = 1D
+
+    ''' <summary>Die Leistungsgrenzen der Wechselrichter, die Blindleistung liefern.</summary>
+    Public Property MinLeisgungsBlindleistung As Decimal
+    Public Property MaxLeisgungsBlindleistung As Decimal
+    Public Property RestMaxLeisgungsBlindleistung As Decimal
+
+    Public Property FacReduc9PZ As Decimal
+
+    ''' <summary>Auflast und Gebäude für die Statik.</summary>
+    Public Property AuflastBerechnen As Boolean
+    Public Property Auflast_kN_pro_m2 As Decimal
+    Public Property MaxAuflast As Decimal
+    Public Property StatikAktiv As Boolean
+    Public Property Gebaeudehoehe As Decimal
+    Public Property Gebaeudebreite As Decimal
+    Public Property IsWandhaken As Boolean
+    Public Property IstFlachdach As Boolean
+    Public Property Bearbeitungsstand As Integer
+    Public Property Sonnenazimuth_Grad As Decimal
+    Public Property VerschattungBerechnet As Boolean
+    Public Property g_gk As Boolean
+
+    ''' <summary>Die Ballastberechnung des Velterex-Gestells.</summary>
+    Public Property VelterexBallastBerechnet As Boolean
+    Public Property VelterexFlaechenlast As Decimal
+    Public Property VelterexBallast As Decimal
+
+    ''' <summary>Ob seit dem Laden eine der Datenbanken geändert wurde.</summary>
+    Public Property ModuldatenbankGeaendert As Boolean
+    Public Property WechselrichterdatenbankGeaendert As Boolean
+    Public Property ArtikeldatenbankGeaendert As Boolean
+
+    ''' <summary>Der Hintergrundprozess der laufenden Auslegung.</summary>
+    Public Property BackgroundWorker_Auslegung As System.ComponentModel.BackgroundWorker
+
+    ''' <summary>Die Kombinationen der manuellen Nachverschaltung und der Speicherauswahl.</summary>
+    Public Property ManuelleKombinationen As Galnelio.Auslegung.Kombination.DataList
+    Public Property PvSpeicherKombinationen As Galnelio.Auslegung.Kombination.DataList
+    Public Property NachverschaltungKombinationLISTE As Galnelio.Auslegung.Kombination.DataList
+    Public Property NachverschaltungKombination As Galnelio.Auslegung.Kombination.Data
+    Public Property DataList_withOption As Galnelio.Auslegung.Kombination.DataList
+
+    ''' <summary>Ergebnisse der Berechnung, die beim Zurücksetzen der Kombinationen verworfen werden.</summary>
+    Public Property Ergebnisse As Object
+    Public Property Ausruestung As Object
+    Public Property Ertrag As Object
+    Public Property Verschaltung As Object
+    Public Property Bedarfsliste As Object
+    Public Property ProjektAuswahl As Object
+
 End Class

@@ -692,4 +692,364 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Namen der Bildschirme, Auslegung und Ausdrucke"
+
+    ''' <summary>Der AC-Anschlussplan des Projekts (wie der Ausdruck des AC-Plans ihn liest).</summary>
+    Public ReadOnly Property Ts() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            Return m_ACAnschlussplan
+        End Get
+    End Property
+
+    ''' <summary>Die Adresse des Standorts (Land, Bundesland).</summary>
+    Public ReadOnly Property Adresse() As Galnelio.Standort.Standort
+        Get
+            Return m_Standort
+        End Get
+    End Property
+
+    ''' <summary>Die Dächer des Projekts unter den Namen, unter denen die Screens sie lesen.</summary>
+    Public ReadOnly Property listeDaecher() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+    End Property
+
+    Public ReadOnly Property Dachflaechen() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+    End Property
+
+    ''' <summary>Der Name der gewählten Lastgangart (Lastgangtyp).</summary>
+    Public Property LastgangName() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+        Set(value As String)
+            m_LastprofilTyp_Gewaehlt = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Lastgang() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
+    Public ReadOnly Property BerechnungsTyp() As String
+        Get
+            Return m_LastprofilTyp_Gewaehlt
+        End Get
+    End Property
+
+    ''' <summary>Der Jahresstromverbrauch in kWh (Jahresverbrauch).</summary>
+    Public ReadOnly Property Stromverbrauch() As Decimal
+        Get
+            Return m_Lastprofil_Gesamtleistung_kWh
+        End Get
+    End Property
+
+    ''' <summary>Die Nennleistung der Anlage in kWp (Anlagenleistung_kWp).</summary>
+    Public ReadOnly Property GesamtNennleistungkWp() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public ReadOnly Property Anlagenleistung() As Double
+        Get
+            Return Anlagenleistung_kWp
+        End Get
+    End Property
+
+    Public Function getDcAnlagengroesse() As Double
+        Return Anlagengroesse_kWp
+    End Function
+
+    Public Function getAnzahlModule() As Integer
+        Return AnzahlModule
+    End Function
+
+    ''' <summary>Die Hauptversion der Programmversion, mit der die Projektdatei geschrieben ist (0 ohne).</summary>
+    Public ReadOnly Property Version() As Double
+        Get
+            If m_ProductVersion Is Nothing Then Return 0
+            Return m_ProductVersion.Major
+        End Get
+    End Property
+
+    ''' <summary>Der Haken "Netzsicherheitsreserve beachten" des Wechselrichterfilters.</summary>
+    Public Property NSRBeachten() As Boolean
+        Get
+            If m_FilterWechselrichter Is Nothing Then Return False
+            Return m_FilterWechselrichter.NSRBeachten
+        End Get
+        Set(value As Boolean)
+            If m_FilterWechselrichter Is Nothing Then m_FilterWechselrichter = New Galnelio.PVGenerator.FilterWechselrichter
+            m_FilterWechselrichter.NSRBeachten = value
+        End Set
+    End Property
+
+    ''' <summary>Die Einspeiseregelung des Wechselrichterfilters (Nothing ohne Filter).</summary>
+    Public ReadOnly Property einspeiseregelung() As Galnelio.Typ.Einspeiseregelung
+        Get
+            If m_FilterWechselrichter Is Nothing Then Return Nothing
+            Return m_FilterWechselrichter.Einspeiseregelung
+        End Get
+    End Property
+
+    ''' <summary>Eigenverbrauch und Autarkie, wie sie im Lastprofil vorgegeben sind.</summary>
+    Public ReadOnly Property ErlaubtEigenverbrauch() As Boolean
+        Get
+            Return m_Lastprofil_Eigenverbrauch
+        End Get
+    End Property
+
+    Public ReadOnly Property EigenverbrauchVorgeben() As Boolean
+        Get
+            Return m_Lastprofil_Eigenverbrauch
+        End Get
+    End Property
+
+    Public ReadOnly Property EigenverbrauchVorgabe() As Decimal
+        Get
+            Return m_Lastprofil_EigenverbrauchWert
+        End Get
+    End Property
+
+    Public ReadOnly Property AutarkieVorgabe() As Decimal
+        Get
+            Return m_Lastprofil_AutarkiequoteWert
+        End Get
+    End Property
+
+    Public ReadOnly Property Autarkiewunsch() As Decimal
+        Get
+            Return m_Lastprofil_AutarkiequoteWert
+        End Get
+    End Property
+
+    Public ReadOnly Property Autarkiequote() As Decimal
+        Get
+            Return m_Lastprofil_AutarkiequoteWert
+        End Get
+    End Property
+
+    ''' <summary>Die Performance Ratio in Prozent (PerformanceRatio ist der Faktor).</summary>
+    Public ReadOnly Property PR() As Decimal
+        Get
+            Return PerformanceRatio * 100D
+        End Get
+    End Property
+
+    ''' <summary>Blindleistung: der Leistungsfaktor cos phi und ob er gesetzt ist.</summary>
+    Public ReadOnly Property istBlindleistungAktiv() As Boolean
+        Get
+            Return m_Leistungsfaktor_CosPhi_checked
+        End Get
+    End Property
+
+    Public Function get_Blindleistungs_Faktor() As Decimal
+        Return m_Leistungsfaktor_CosPhi
+    End Function
+
+    Public Function getCosPhi() As Decimal
+        Return m_Leistungsfaktor_CosPhi
+    End Function
+
+    Public Function getGelaendekategorie() As Galnelio.Standort.Typ.Gelaendekategorie
+        Return m_GelaendeKategorie
+    End Function
+
+    Public ReadOnly Property Gelaende() As Galnelio.Standort.Typ.Gelaendekategorie
+        Get
+            Return m_GelaendeKategorie
+        End Get
+    End Property
+
+    Public ReadOnly Property GK() As Galnelio.Standort.Typ.Gelaendekategorie
+        Get
+            Return m_GelaendeKategorie
+        End Get
+    End Property
+
+    ''' <summary>Die Standortangaben der Standortmaske (Tiefland, Abstände).</summary>
+    Public ReadOnly Property g_Tiefland() As Boolean
+        Get
+            Return m_NorddeutschesTiefland
+        End Get
+    End Property
+
+    Public ReadOnly Property g_Kuestenabstand() As Decimal
+        Get
+            Return m_AbstandZurMeeresKueste
+        End Get
+    End Property
+
+    Public ReadOnly Property g_Stadtabstand() As Decimal
+        Get
+            Return m_AbstandStadtrand
+        End Get
+    End Property
+
+    Public ReadOnly Property g_Standort() As Galnelio.Standort.Standort
+        Get
+            Return m_Standort
+        End Get
+    End Property
+
+    Public ReadOnly Property Standortdaten() As Galnelio.Standort.Standort
+        Get
+            Return m_Standort
+        End Get
+    End Property
+
+    Public ReadOnly Property IstSchnellauslegung() As Boolean
+        Get
+            Return m_Schnellauslegung
+        End Get
+    End Property
+
+    Public ReadOnly Property MehrereDaecher() As Boolean
+        Get
+            Return m_DachuebergreifendVerschalten
+        End Get
+    End Property
+
+    Public ReadOnly Property BenutzerArtikelnummernVerwenden() As Boolean
+        Get
+            Return m_BenutzeUserArtikelnummer
+        End Get
+    End Property
+
+    ''' <summary>Ob die Anlage einen Speicher hat (ein Speicher gewählt).</summary>
+    Public ReadOnly Property HasSpeicher() As Boolean
+        Get
+            Return m_GewaehltePVSpeicherArtikelnummern IsNot Nothing AndAlso m_GewaehltePVSpeicherArtikelnummern.Count > 0
+        End Get
+    End Property
+
+    ''' <summary>Was berechnet vorliegt (für die Auswahl der Präsentationsseiten).</summary>
+    Public ReadOnly Property StatikBerechnet() As Boolean
+        Get
+            Return Statik IsNot Nothing
+        End Get
+    End Property
+
+    Public ReadOnly Property LastberechnungVorhanden() As Boolean
+        Get
+            Return Lastberechnung IsNot Nothing
+        End Get
+    End Property
+
+    Public ReadOnly Property BallastberechnungVorhanden() As Boolean
+        Get
+            Return Auflastberechnung IsNot Nothing
+        End Get
+    End Property
+
+    Public ReadOnly Property WirtschaftlichkeitBerechnet() As Boolean
+        Get
+            Return m_WirtProjekt IsNot Nothing
+        End Get
+    End Property
+
+    Public ReadOnly Property PreiseVorhanden() As Boolean
+        Get
+            Return m_Preiskalkulation_Summe <> 0D
+        End Get
+    End Property
+
+    ''' <summary>Die Kombinationen unter den Namen der Auslegungs- und Speicherscreens.</summary>
+    Public Property KomponentenDaten() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombination
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.DataList)
+            m_kombination = value
+        End Set
+    End Property
+
+    ''' <summary>Die aktuelle (gewählte) Kombination; setzen wählt sie (Nothing: keine).</summary>
+    Public Property AktuelleKombination() As Galnelio.Auslegung.Kombination.Data
+        Get
+            Return AusgewaehlteKombination
+        End Get
+        Set(value As Galnelio.Auslegung.Kombination.Data)
+            setSelectetAuslegung(Me, value)
+        End Set
+    End Property
+
+    Public ReadOnly Property ItemVerschaltung() As Galnelio.Auslegung.Kombination.DataList
+        Get
+            Return m_kombination
+        End Get
+    End Property
+
+    ''' <summary>Die gewählte Kombination: die erste der Kombination (Nothing ohne).</summary>
+    Public ReadOnly Property AusgewaehlteKombination() As Galnelio.Auslegung.Kombination.Data
+        Get
+            If m_kombination Is Nothing OrElse m_kombination.Count = 0 Then Return Nothing
+            Return m_kombination(0)
+        End Get
+    End Property
+
+    Public ReadOnly Property defaultKombination() As Galnelio.Auslegung.Kombination.Data
+        Get
+            Return AusgewaehlteKombination
+        End Get
+    End Property
+
+    ''' <summary>Die Auslegungsergebnisse setzen (die Kombinationen der Auslegung).</summary>
+    Public Shared Sub setAuslegungsResultate(ByVal p_Projekt As Projekt, ByVal p_Kombinationen As List(Of Galnelio.Auslegung.Kombination.Data))
+        Dim liste As New Galnelio.Auslegung.Kombination.DataList
+        If p_Kombinationen IsNot Nothing Then
+            For Each kombination As Galnelio.Auslegung.Kombination.Data In p_Kombinationen
+                liste.Add(kombination)
+            Next
+        End If
+        p_Projekt.KombinationListe = liste
+    End Sub
+
+    ''' <summary>Die gewählte Auslegung setzen (Nothing: keine gewählt).</summary>
+    Public Shared Sub setSelectetAuslegung(ByVal p_Projekt As Projekt, ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data)
+        Dim liste As New Galnelio.Auslegung.Kombination.DataList
+        If p_Kombination IsNot Nothing Then liste.Add(p_Kombination)
+        p_Projekt.Kombination = liste
+    End Sub
+
+    ''' <summary>Die Projektdaten der Maske übernehmen.</summary>
+    Public Sub uebernehmeDaten(ByVal p_Projektdaten As Galnelio.Kontakt.Projektdaten)
+        m_Projektdaten = p_Projektdaten
+    End Sub
+
+#End Region
+
+#Region "Weitere Namen"
+
+    ''' <summary>Ob das Projekt gedruckt werden kann (isPrintable).</summary>
+    Public ReadOnly Property DruckMoeglich() As Boolean
+        Get
+            Return isPrintable()
+        End Get
+    End Property
+
+    ''' <summary>Die Gebäudehöhe in Metern (Gebaeudehoehe in mm).</summary>
+    Public ReadOnly Property Gebaeudehoehe_m() As Decimal
+        Get
+            Return Gebaeudehoehe / 1000D
+        End Get
+    End Property
+
+    ''' <summary>Die vom Anwender gesetzte Höhe über NN (Nothing ohne).</summary>
+    Public ReadOnly Property ERstelltHNN() As Decimal?
+        Get
+            If m_BenutzerHNN_m = 0D Then Return Nothing
+            Return m_BenutzerHNN_m
+        End Get
+    End Property
+
+#End Region
+
 End Class
