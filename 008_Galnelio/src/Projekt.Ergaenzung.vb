@@ -102,4 +102,56 @@ Partial Public Class Projekt
     Public Property Bedarfsliste As Object
     Public Property ProjektAuswahl As Object
 
+    ''' <summary>
+    ''' Die Einstellungen der Auslegung, die das Projekt hält: Konsistenzlastgang erzwingen, ob die
+    ''' Speicherkapazitäten erweitert sind, und die Vorgaben, die es aus dem Wechselrichterfilter liest
+    ''' (Einspeiseregelung, SolarEdge-DC-Optimierer) und aus der Einspeisebegrenzung.
+    ''' </summary>
+    Public Class AuslegungsEinstellungen
+
+        Private ReadOnly m_Projekt As Projekt
+
+        Public Sub New(ByVal p_Projekt As Projekt)
+            m_Projekt = p_Projekt
+        End Sub
+
+        Public Property KonsistenzlastgangErzwingen As Boolean
+        Public Property SpeicherKapazitaetenErweitert As Galnelio.Typ.EntscheidungErweitert
+
+        Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
+            Get
+                If m_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
+                Return m_Projekt.FilterWechselrichter.Einspeiseregelung
+            End Get
+        End Property
+
+        Public ReadOnly Property EinspeiseregelungAktiv As Boolean
+            Get
+                Return m_Projekt.EinspeisebegrenzungAktiv
+            End Get
+        End Property
+
+        Public ReadOnly Property OptimiereVorgabe_SolarEdge_DCOptimiererTyp As Galnelio.Typ.SolarEdgeDCOptimizertyp
+            Get
+                If m_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
+                Return m_Projekt.FilterWechselrichter.DCOptimizerTyp
+            End Get
+        End Property
+
+    End Class
+
+    Private m_Einstellungen As AuslegungsEinstellungen
+
+    ''' <summary>Die Einstellungen der Auslegung (beim ersten Lesen angelegt).</summary>
+    Public ReadOnly Property Einstellungen() As AuslegungsEinstellungen
+        Get
+            If m_Einstellungen Is Nothing Then m_Einstellungen = New AuslegungsEinstellungen(Me)
+            Return m_Einstellungen
+        End Get
+    End Property
+
+    ''' <summary>Die Stücklisten, die die Druckauswahl prüft.</summary>
+    Public Property BillOfMaterials As Galnelio.Stueckliste.BillOfMaterials
+    Public Property CustomBillOfMaterialOrganizerARP As Galnelio.Stueckliste.BillOfMaterials
+
 End Class

@@ -1052,4 +1052,37 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Das selektierte Dach"
+
+    ''' <summary>Das Gestell, das Modul und das Gestellsystem des selektierten Dachs (Nothing ohne Dach).</summary>
+    Public ReadOnly Property Gestell() As Galnelio.Interface.Gestellsystem.IGestellsystem
+        Get
+            If ModPVscout.getAktuellesDach() Is Nothing Then Return Nothing
+            Return ModPVscout.getAktuellesDach().Gestell
+        End Get
+    End Property
+
+    Public ReadOnly Property Modul() As Galnelio.Interface.Zeichnung.IPVModul
+        Get
+            If ModPVscout.getAktuellesDach() Is Nothing Then Return Nothing
+            Return ModPVscout.getAktuellesDach().Modul
+        End Get
+    End Property
+
+    Public ReadOnly Property Gestellsystem() As Galnelio.Interface.Gestellsystem.IGestellsystem
+        Get
+            If ModPVscout.getAktuellesDach() Is Nothing Then Return Nothing
+            Return ModPVscout.getAktuellesDach().Gestellsystem
+        End Get
+    End Property
+
+    ''' <summary>Das selektierte Dach.</summary>
+    Public ReadOnly Property Dach() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return ModPVscout.getAktuellesDach()
+        End Get
+    End Property
+
+#End Region
+
 End Class
