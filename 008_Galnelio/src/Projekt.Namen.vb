@@ -1085,4 +1085,48 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Druckauswahl, Stücklisten und AC-Plan unter weiteren Namen"
+
+    ''' <summary>Einen Teil des Ausdrucks an- oder abwählen (setAuswahlAusdruck).</summary>
+    Public Sub setzeDruckAuswahl(ByVal p_Was As DruckAuswahl.enumWasIstZuDrucken, ByVal p_Drucken As Boolean)
+        setAuswahlAusdruck(p_Was, p_Drucken)
+    End Sub
+
+    Public Sub AddToDruckAuswahl(ByVal p_Was As DruckAuswahl.enumWasIstZuDrucken, ByVal p_Drucken As Boolean)
+        setAuswahlAusdruck(p_Was, p_Drucken)
+    End Sub
+
+    ''' <summary>Die Bestellstückliste (wie getStuecklisteBestellung: die Stückliste des Dachs/Felds).</summary>
+    Public Function getBestellStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
+        Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
+    End Function
+
+    ''' <summary>Die Unterverteilungen des AC-Anschlussplans (Nothing ohne Plan).</summary>
+    Public ReadOnly Property Unterverteilungen() As List(Of Galnelio.ACAnschlussPlan.ItemUnterverteilung)
+        Get
+            If m_ACAnschlussplan Is Nothing Then Return Nothing
+            Return m_ACAnschlussplan.m_arrACAnschlussplanUnterverteilungItem
+        End Get
+    End Property
+
+    ''' <summary>Der Stromkreis einer Unterverteilung (getUnterverteilungByID).</summary>
+    Public Function getStromkreisUVByID(ByVal p_ID As Integer) As Galnelio.ACAnschlussPlan.ItemUnterverteilung
+        Return getUnterverteilungByID(p_ID)
+    End Function
+
+    ''' <summary>Das Land der Länderfreigabe, nach dem der Wechselrichterfilter filtert.</summary>
+    Public ReadOnly Property ActiveLand() As Galnelio.Artikel.Laenderfreigabe.Land
+        Get
+            If m_FilterWechselrichter Is Nothing Then Return Nothing
+            Return m_FilterWechselrichter.LandLaenderfreigabe
+        End Get
+    End Property
+
+    ''' <summary>Das Lastprofil des Projekts (getAktuellenLastgang).</summary>
+    Public Function getLastprofilData() As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+        Return getAktuellenLastgang()
+    End Function
+
+#End Region
+
 End Class
