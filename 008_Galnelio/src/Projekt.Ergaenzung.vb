@@ -154,4 +154,31 @@ Partial Public Class Projekt
     Public Property BillOfMaterials As Galnelio.Stueckliste.BillOfMaterials
     Public Property CustomBillOfMaterialOrganizerARP As Galnelio.Stueckliste.BillOfMaterials
 
+    ''' <summary>Der Protokollschreiber für die Fehler der Stücklistenberechnung.</summary>
+    Private Shared ReadOnly logger As New Galnelio.Log.Logger
+
+    ''' <summary>Die tiefste und die höchste Modultemperatur der Auslegung (TemperaturMin/TemperaturMax).</summary>
+    Private Function GibMinimaleTemperatur() As Decimal
+        Return TemperaturMin
+    End Function
+
+    Private Function GibMaximaleTemperatur() As Decimal
+        Return TemperaturMax
+    End Function
+
+    ''' <summary>Das (aktive) Wechselrichter-/Speicherpaket mit der Artikelnummer aus der Datenbank; Nothing ohne.</summary>
+    Private Function GibSpeicherpaket(ByVal p_Artikelnummer As String) As PVscout.Artikel.Wechselrichterpaket
+        Return ModPVscout.getWechselrichterpakete(p_Artikelnummer)
+    End Function
+
+    ''' <summary>Der Speicher mit der Artikelnummer aus der Akku-Datenbank; Nothing ohne.</summary>
+    Private Function GibPvSpeicher(ByVal p_Artikelnummer As String) As Galnelio.Artikel.PvSpeicher
+        Dim liste As List(Of Galnelio.Artikel.PvSpeicher) = ModPVscout.getAkkuDatabase()
+        If liste Is Nothing Then Return Nothing
+        For Each speicher As Galnelio.Artikel.PvSpeicher In liste
+            If speicher.Artikelnummer = p_Artikelnummer Then Return speicher
+        Next
+        Return Nothing
+    End Function
+
 End Class
