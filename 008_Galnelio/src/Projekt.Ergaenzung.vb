@@ -181,4 +181,12 @@ Partial Public Class Projekt
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' Die Peripherie (Stelle der DC-Kette: PV, MV1, YST, MV2, DCF, WR), an der eine Kabelstrecke
+    ''' beginnt (Von) oder endet (Nach): die gemeinsame Instanz des Index, mit der die Strecke sie hält.
+    ''' </summary>
+    Private Shared Function getPerepherie(ByVal p_Index As Galnelio.Typ.PerepherieIndex) As Galnelio.Typ.PerepherieIndex
+        Return p_Index
+    End Function
+
 End Class
