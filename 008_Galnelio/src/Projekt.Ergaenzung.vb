@@ -189,4 +189,26 @@ Partial Public Class Projekt
         Return p_Index
     End Function
 
+    ''' <summary>Die Fehlerart der Meldungen, die beim Einlesen automatisch entstehen (Schlüssel).</summary>
+    Private Const cst_Fehler_automatisch As String = "cst_Fehler_automatisch"
+
+    ''' <summary>
+    ''' Die Fehlermeldung beim Einlesen einer Projektdatei: sie geht mit Titel, Fehlerart und Text
+    ''' ins Fehlerprotokoll.
+    ''' </summary>
+    Private NotInheritable Class GlobalServiceManager
+
+        Private Sub New()
+        End Sub
+
+        Public Shared ReadOnly ExceptionMgr As New ExceptionManager
+
+        Public Class ExceptionManager
+            Public Sub CreateException(ByVal p_Titel As String, ByVal p_Art As String, ByVal p_Text As String)
+                Galnelio.Log.Log.Add(p_Titel & " (" & p_Art & "): " & p_Text)
+            End Sub
+        End Class
+
+    End Class
+
 End Class

@@ -576,5 +576,34 @@ Namespace Galnelio.Standort
 
 #End Region
 
-    End Class
+            ''' <summary>
+        ''' Die Kennung des Standorts (seine ID) und der Ort (die Gemeinde), unter den Namen, unter
+        ''' denen die Standortlisten, das Projekt und der Druck sie lesen: Ort, Gemeinde und
+        ''' GemeindeSchluessel sind IDOrt.
+        ''' </summary>
+        Public ReadOnly Property Kennung() As String
+            Get
+                Return ID
+            End Get
+        End Property
+
+        Public ReadOnly Property Ort() As String
+            Get
+                Return IDOrt
+            End Get
+        End Property
+
+        Public ReadOnly Property Gemeinde() As String
+            Get
+                Return IDOrt
+            End Get
+        End Property
+
+        Public ReadOnly Property GemeindeSchluessel() As String
+            Get
+                Return IDOrt
+            End Get
+        End Property
+
+End Class
 End Namespace
