@@ -234,5 +234,41 @@ Namespace Galnelio
         ''' <summary>Der Expertenmodus der PV-Modulauswahl (gespeicherter Filter als Vorgabe); ohne Einstellung aus.</summary>
         Public Property ExpertenMode As Boolean
 
+            ''' <summary>Die Ertragsprognose in den Auslegungsalternativen zeigen (AuslegungsalternativenErtragZeigen).</summary>
+        Public ReadOnly Property ZeigeErtragsprognose As Boolean
+            Get
+                Return AuslegungsalternativenErtragZeigen
+            End Get
+        End Property
+
+        ''' <summary>Die Kultur der Oberfläche (CultureInfo).</summary>
+        Public Property Kultur As System.Globalization.CultureInfo
+            Get
+                Return CultureInfo
+            End Get
+            Set(value As System.Globalization.CultureInfo)
+                CultureInfo = value
+            End Set
+        End Property
+
+        ''' <summary>Die Einstellungen speichern (SaveSettings).</summary>
+        Public Sub Save()
+            SaveSettings()
+        End Sub
+
+        ''' <summary>Ob der Proxyserver verwendet wird (ProxyServerVerwenden).</summary>
+        Public ReadOnly Property UseProxy As Boolean
+            Get
+                Return ProxyServerVerwenden
+            End Get
+        End Property
+
+        ''' <summary>Der höchste zulässige Spannungsabfall (MaximalerSpannungsabfall).</summary>
+        Public ReadOnly Property Spannung_SpannungsabfallMax_V As Decimal
+            Get
+                Return MaximalerSpannungsabfall
+            End Get
+        End Property
+
     End Class
 End Namespace

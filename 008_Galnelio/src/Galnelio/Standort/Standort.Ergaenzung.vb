@@ -605,5 +605,5 @@ Namespace Galnelio.Standort
             End Get
         End Property
 
-End Class
+    End Class
 End Namespace
