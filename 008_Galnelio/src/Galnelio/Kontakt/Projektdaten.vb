@@ -506,5 +506,26 @@ Public Class Projektdaten : Inherits Kontakt
 		End Set
 	End Property
 
+	''' <summary>
+	''' Der Blitzschutz unter den Namen, unter denen die Zusammenfassung ihn druckt: äußerer Blitzschutz
+	''' ist BlitzschutzVorhanden, innerer Blitzschutz der Überspannungsschutz Typ 2 (UessTyp2).
+	''' </summary>
+	Public ReadOnly Property AeussererBlitzschutz() As Boolean
+		Get
+			Return Me.BlitzschutzVorhanden
+		End Get
+	End Property
+
+	Public ReadOnly Property InnererBlitzschutz() As Boolean
+		Get
+			Return Me.UessTyp2
+		End Get
+	End Property
+
+	''' <summary>Die Einspeisevergütung der drei Leistungsstufen, wie die Wirtschaftlichkeitsmaske sie setzt (gehalten).</summary>
+	Public Property VerguetungStufe1 As Decimal
+	Public Property VerguetungStufe2 As Decimal
+	Public Property VerguetungStufe3 As Decimal
+
 End Class
 End Namespace
