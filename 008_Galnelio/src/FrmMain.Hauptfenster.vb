@@ -385,6 +385,42 @@ Partial Public Class FrmMain
         Me.Cursor = Cursors.Default
     End Sub
 
+    ''' <summary>Sanduhr zeigen und wieder ausblenden (startWartecursor/stopWartecursor).</summary>
+    Public Sub showWaitCursor()
+        Me.startWartecursor()
+    End Sub
+
+    Public Sub hideWaitCursor()
+        Me.stopWartecursor()
+    End Sub
+
+    ''' <summary>Das Projekt, das das Hauptfenster zeigt (g_projekt), und ob eines offen ist.</summary>
+    Public ReadOnly Property Projekt As Projekt
+        Get
+            Return ModPVscout.g_projekt
+        End Get
+    End Property
+
+    Public ReadOnly Property HasOpenProject As Boolean
+        Get
+            Return ModPVscout.g_projekt IsNot Nothing
+        End Get
+    End Property
+
+    ''' <summary>Ob gerade eine Auslegung im Hintergrund rechnet.</summary>
+    Public ReadOnly Property IsBusy As Boolean
+        Get
+            Return ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.BackgroundWorker_Auslegung IsNot Nothing AndAlso ModPVscout.g_projekt.BackgroundWorker_Auslegung.IsBusy
+        End Get
+    End Property
+
+    ''' <summary>Das Hauptfenster des Programms (g_dlgMain).</summary>
+    Public Shared ReadOnly Property Instance As FrmMain
+        Get
+            Return ModPVscout.g_dlgMain
+        End Get
+    End Property
+
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
     Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)
         Me.panPicScroller.Visible = p_visible
