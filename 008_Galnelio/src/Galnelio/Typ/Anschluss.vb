@@ -30,6 +30,15 @@ Namespace Galnelio.Typ
             Return New Anschluss() {UNBEKANNT, KLEMME, MC, MC3, MC4, TYCO, SUNCLIX, LUMBERG, H_PLUS_S, YUKITA}
         End Function
 
+        ''' <summary>Alle Anschlusstypen (getItems), unter den Namen, unter denen Ausdruck und Infomasken sie lesen.</summary>
+        Public Shared Function GetAll() As Anschluss()
+            Return getItems()
+        End Function
+
+        Public Shared Function getAnschlusstypen() As List(Of Anschluss)
+            Return New List(Of Anschluss)(getItems())
+        End Function
+
         Public Function Copy() As Anschluss
             Return New Anschluss(Me.TextKey)
         End Function
