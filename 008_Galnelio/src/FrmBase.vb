@@ -179,6 +179,11 @@ Public Class FrmBase
         Me.labStatus.Text = String.Empty
     End Sub
 
+    ''' <summary>Zeigt einen Hinweis (z. B. eine Fehlermeldung der Eingabe) in der Statuszeile des Dialogs.</summary>
+    Public Sub DisplayHelp(ByVal p_Text As String)
+        Me.setStatus(p_Text)
+    End Sub
+
 #End Region
 
 #Region "Methoden"

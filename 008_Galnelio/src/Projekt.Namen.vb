@@ -1129,4 +1129,15 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Gebäude"
+
+    ''' <summary>Das Gebäude (Höhen, Montageart), wie es das selektierte Dach hält.</summary>
+    Public ReadOnly Property Gebaeude() As PVscout.Dachzeichnung.DatenDachzeichnung
+        Get
+            Return ModPVscout.getAktuellesDach()
+        End Get
+    End Property
+
+#End Region
+
 End Class
