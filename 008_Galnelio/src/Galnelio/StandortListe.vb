@@ -321,6 +321,11 @@ Public Class StandortListe
     ''' Gives one item per distinct continent ID, in order of first appearance, using the name from
     ''' the first row with that ID.
     ''' </summary>
+    ''' <summary>Die Kontinente der Liste (getKontinente), wie die Masken sie durchlaufen.</summary>
+    Public Function ToArray() As Galnelio.Controls.ComboBoxItemListe()
+        Return getKontinente()
+    End Function
+
     Public Function getKontinente() As Galnelio.Controls.ComboBoxItemListe()
 
         Dim temp As ArrayList = Nothing

@@ -86,6 +86,16 @@ Namespace Galnelio.Controls.Navigation
             addRegisterkarte(Galnelio.Sprache.Sprache.getText(p_TextKey), p_ID)
         End Sub
 
+        ''' <summary>Entfernt alle Karten; danach ist keine gewählt.</summary>
+        Public Sub Clear()
+            m_Titel.Clear()
+            m_IDs.Clear()
+            m_Flaechen.Clear()
+            m_SelectedID = Nothing
+            m_StartIndex = 0
+            Invalidate()
+        End Sub
+
         Public Function getID(ByVal p_Index As Integer) As String
             If p_Index < 0 OrElse p_Index >= m_IDs.Count Then Return Nothing
             Return m_IDs(p_Index)
