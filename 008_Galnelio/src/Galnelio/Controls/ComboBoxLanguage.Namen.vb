@@ -29,6 +29,13 @@ Namespace Galnelio.Controls
             Return CType(Me.SelectedItem, T)
         End Function
 
+        ''' <summary>Der gewählte Eintrag als Wert (wie getSelected); ohne gewählten Wert der Vorgabewert p_Vorgabe.</summary>
+        Public Function getValueAsEnum(ByVal p_Vorgabe As Galnelio.Typ.Base) As Galnelio.Typ.Base
+            Dim wert As Galnelio.Typ.Base = Me.getSelected()
+            If wert Is Nothing Then Return p_Vorgabe
+            Return wert
+        End Function
+
         ''' <summary>Wählt den Eintrag p_item.</summary>
         Public Sub selectItem(ByVal p_item As Object)
             Me.SelectedItem = p_item
