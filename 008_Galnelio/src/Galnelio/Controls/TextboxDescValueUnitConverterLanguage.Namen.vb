@@ -63,6 +63,36 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Größter und kleinster zulässiger Wert (MaxValue/MinValue), wie Designer und Masken sie setzen.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MaximumValue As Decimal
+            Get
+                Return Me.MaxValue
+            End Get
+            Set(value As Decimal)
+                Me.MaxValue = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property MinimumValue As Decimal
+            Get
+                Return Me.MinValue
+            End Get
+            Set(value As Decimal)
+                Me.MinValue = value
+            End Set
+        End Property
+
+        Public Sub setMaxValue(ByVal p_Wert As Decimal)
+            Me.MaxValue = p_Wert
+        End Sub
+
+        Public Sub setMinValue(ByVal p_Wert As Decimal)
+            Me.MinValue = p_Wert
+        End Sub
+
+
     End Class
 
 End Namespace
