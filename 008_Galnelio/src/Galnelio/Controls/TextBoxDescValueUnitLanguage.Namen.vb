@@ -564,6 +564,17 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Nur Zahlen zulassen (NumbersOnly), wie die Designer der AC-Plan-Maske es setzen.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property IsNumeric As Boolean
+            Get
+                Return Me.NumbersOnly
+            End Get
+            Set(ByVal value As Boolean)
+                Me.NumbersOnly = value
+            End Set
+        End Property
+
         <System.ComponentModel.Browsable(False)> _
         Public Property NumericOnly As Boolean
             Get
