@@ -211,4 +211,18 @@ Partial Public Class Projekt
 
     End Class
 
+    ''' <summary>
+    ''' Die Dachausrichtung, die ein Dach ohne Ausrichtung in der Projektdatei bekommt: die
+    ''' Vorgabe der Programmeinstellungen (defaultDachAusrichtung, in Grad); ohne Zahl dort 0 (Süden).
+    ''' </summary>
+    Public Shared ReadOnly Property ausrichtung_default As Single
+        Get
+            Dim wert As Single
+            If ModPVscout.g_SettingsApplication IsNot Nothing AndAlso Single.TryParse(ModPVscout.g_SettingsApplication.defaultDachAusrichtung, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, wert) Then
+                Return wert
+            End If
+            Return 0
+        End Get
+    End Property
+
 End Class
