@@ -28,5 +28,19 @@ Namespace Galnelio.Sprache
             Return Sprache.getText(p_TextKey)
         End Function
 
+        Public Shared Function Uebersetze(ByVal p_TextKey As String) As String
+            Return Sprache.getText(p_TextKey)
+        End Function
+
+        ''' <summary>Die Kultur der Oberflächentexte; setzen liest die Sprachdatei dieser Kultur (Sprache.readLanguageFile).</summary>
+        Public Shared Property AktuelleKultur As System.Globalization.CultureInfo
+            Get
+                Return Sprache.CurrentCultureInfo
+            End Get
+            Set(value As System.Globalization.CultureInfo)
+                Sprache.readLanguageFile(value)
+            End Set
+        End Property
+
     End Class
 End Namespace
