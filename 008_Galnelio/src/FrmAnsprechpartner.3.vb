@@ -316,4 +316,25 @@ Partial Public Class FrmAnsprechpartner
     End Sub
 
 #End Region
+#Region "Warten"
+
+    ''' <summary>Der Mauszeiger vor dem Warten, den beendeWarten wieder herstellt (Nothing: es wird nicht gewartet).</summary>
+    Private Wartestatus As Cursor
+
+    ''' <summary>Sanduhr zeigen, solange Export oder Import laufen; p_Status merkt sich den bisherigen Mauszeiger.</summary>
+    Private Sub starteWarten(ByRef p_Status As Cursor)
+        p_Status = Me.Cursor
+        Me.Cursor = Cursors.WaitCursor
+    End Sub
+
+    ''' <summary>Den Mauszeiger vor dem Warten wieder herstellen (mehrfacher Aufruf schadet nicht).</summary>
+    Private Sub beendeWarten(ByRef p_Status As Cursor)
+        If p_Status IsNot Nothing Then
+            Me.Cursor = p_Status
+            p_Status = Nothing
+        End If
+    End Sub
+
+#End Region
+
 End Class
