@@ -146,6 +146,19 @@ Partial Public Module ModPVscout
         Return l_Liste.Find(Function(v) v IsNot Nothing AndAlso v.Artikelnummer = p_Artikelnummer)
     End Function
 
+    ''' <summary>
+    ''' Der Artikel zur Artikelnummer aus der Artikeldatenbank, auch wenn er nicht mehr verfügbar ist
+    ''' (anders als getArtikelAusDB); Nothing, wenn keiner.
+    ''' </summary>
+    Private Function getArtikelByArtikelnummer(ByVal p_Artikelnummer As String) As Galnelio.Artikel.Artikel
+        Dim l_Datenbank As Galnelio.Artikel.Artikel() = getArtikelDatabase()
+        If l_Datenbank Is Nothing Then Return Nothing
+        For Each l_Artikel As Galnelio.Artikel.Artikel In l_Datenbank
+            If l_Artikel IsNot Nothing AndAlso l_Artikel.Artikelnummer() = p_Artikelnummer Then Return l_Artikel
+        Next
+        Return Nothing
+    End Function
+
     Private Sub CheckArtikelUndDerenPreiseVerfuegbarkeiten()
 
         Dim l_ArtikelListe As List(Of Artikel) = getArtikelFuerCheckPreiseVerfuegbarkeiten()

@@ -170,6 +170,11 @@ Public Module ModPfadangaben
     Public Function getPfadStandorte() As String
         Return getPfadStandorteDefault()
     End Function
+
+    ''' <summary>Der Ordner der Standortdaten (getPfadStandorte), aus dem der Standort des Projekts gelesen wird.</summary>
+    Public Function getStandortDatenpfad() As String
+        Return getPfadStandorte()
+    End Function
 #End Region
 
 #Region "Private Function getPfadStandorteDefault As String"

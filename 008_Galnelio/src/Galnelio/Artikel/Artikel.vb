@@ -136,6 +136,13 @@ Namespace Galnelio.Artikel
             ArtikelIstVerfuegbar = p_Verfuegbar
         End Sub
 
+        ''' <summary>Ob der Artikel ausgelaufen (nicht mehr verfügbar) ist: Not ArtikelIstVerfuegbar.</summary>
+        Public ReadOnly Property Ausgelaufen As Boolean
+            Get
+                Return Not ArtikelIstVerfuegbar
+            End Get
+        End Property
+
         ''' <summary>Die Artikelnummer (unter den Namen der Exporte und Masken).</summary>
         Public Property ArtNr As String
             Get
