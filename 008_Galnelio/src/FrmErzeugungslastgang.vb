@@ -5,6 +5,23 @@ Imports Galnelio.Artikel
 
 Partial Public Class FrmErzeugungslastgang
 
+	''' <summary>
+	''' Der Dialog des Erzeugungslastgangs über dem Hauptfenster: füllt Standort- und Modulauswahl und
+	''' zeigt die Werte, die das Projekt hält.
+	''' </summary>
+	Public Sub New(ByVal p_Parent As System.Windows.Forms.Form)
+		MyBase.New(p_Parent, String.Empty)
+		InitializeComponent()
+		Me.initComboboxenStandort()
+		Me.initComboboxenPVModul()
+		Me.schreibeWerteAufGUI()
+	End Sub
+
+	''' <summary>Übernimmt die Eingaben ins Projekt (SaveDialogData).</summary>
+	Public Sub uebernehmen()
+		Me.SaveDialogData()
+	End Sub
+
 #Region "Standort über die Comboboxen"
 
 	Private Sub initComboboxenStandort()
