@@ -264,5 +264,23 @@ Partial Public Module ModPVscout
 
     End Function
 
+    ''' <summary>
+    ''' Wie oft die Verschaltung in der Kombination des Projekts verbaut wird, die sie enthält
+    ''' (m_listVerschaltungenWieOft); 1, wenn keine Kombination des Projekts sie enthält. Das Projekt
+    ''' hält eine Kombinationsliste für alle Dächer, p_DachID wählt darin nichts aus.
+    ''' </summary>
+    Private Function anzahlVerschaltung(ByVal p_Verschaltung As Object, ByVal p_DachID As Integer) As Integer
+        If g_projekt IsNot Nothing AndAlso g_projekt.Kombination IsNot Nothing Then
+            For Each kombination As Galnelio.Auslegung.Kombination.Data In g_projekt.Kombination.getKombinationen()
+                If kombination Is Nothing Then Continue For
+                Dim index As Integer = kombination.getVerschaltungen(False).IndexOf(TryCast(p_Verschaltung, Verschaltung))
+                If index >= 0 AndAlso index < kombination.m_listVerschaltungenWieOft.Count Then
+                    Return kombination.m_listVerschaltungenWieOft(index)
+                End If
+                If index >= 0 Then Return 1
+            Next
+        End If
+        Return 1
+    End Function
 
 End Module

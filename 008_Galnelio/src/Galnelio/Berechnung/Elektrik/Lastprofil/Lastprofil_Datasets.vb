@@ -6,5 +6,15 @@ Namespace Galnelio.Berechnung.Elektrik.Lastprofil
     Public Class Lastprofil_Datasets
         Public Property Jahr As String
         Public Property ArrayLastprofil As Lastprofil_Data()
+
+        ''' <summary>Die Lastgänge des Jahres (ArrayLastprofil), wie der Lastgangimport sie setzt.</summary>
+        Public Property Lastprofil As Lastprofil_Data()
+            Get
+                Return ArrayLastprofil
+            End Get
+            Set(value As Lastprofil_Data())
+                ArrayLastprofil = value
+            End Set
+        End Property
     End Class
 End Namespace
