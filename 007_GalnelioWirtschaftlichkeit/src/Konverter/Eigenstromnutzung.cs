@@ -12,7 +12,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
   /// <summary>
   /// Die Ergebnislisten aus der Berechnung, hier die Entlohnung nach der Typisierung gehalten.
   /// </summary>
-  public class Eigenstromnutzung : IXmlSerializable
+  public partial class Eigenstromnutzung : IXmlSerializable
   {
     #region Properties und Variablen
 

@@ -8,7 +8,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
   /// <summary>
   /// Finanzierungsdaten einer Investition.
   /// </summary>
-  public class Finanzierung
+  public partial class Finanzierung
   {
     private const string XmlElementInvestitionskostenInhalt = "InvestitionskostenInhalt";
     private const string XmlElementKreditEintrag = "KreditEintrag";

@@ -30,5 +30,31 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             get { return this.WirtBetriebskosten; }
             set { this.WirtBetriebskosten = value; }
         }
+
+        /// <summary>die Strompreis-Vorgaben (WirtEigenstromnutzung), angelegt beim ersten Zugriff</summary>
+        public Eigenstromnutzung getStrom()
+        {
+            if (this.WirtEigenstromnutzung == null) this.WirtEigenstromnutzung = new Eigenstromnutzung();
+            return this.WirtEigenstromnutzung;
+        }
+
+        /// <summary>die Anlagendaten des Projekts (Projektdaten, Steuer, Betriebskosten)</summary>
+        public Anlage getAnlage()
+        {
+            return new Anlage(this);
+        }
+
+        /// <summary>die Anlagendaten des Projekts (getAnlage)</summary>
+        public Anlage Anlage
+        {
+            get { return this.getAnlage(); }
+        }
+
+        /// <summary>die Finanzierung (WirtFinanzierung), angelegt beim ersten Zugriff</summary>
+        public Finanzierung getFinanzierung()
+        {
+            if (this.WirtFinanzierung == null) this.WirtFinanzierung = new Finanzierung();
+            return this.WirtFinanzierung;
+        }
     }
 }
