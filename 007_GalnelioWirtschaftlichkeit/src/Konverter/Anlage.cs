@@ -1,3 +1,5 @@
+using Galnelio.Wirtschaftlichkeit.Konverter.Typ;
+
 namespace Galnelio.Wirtschaftlichkeit.Konverter
 {
     /// <summary>
@@ -30,6 +32,55 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         {
             get { return this.m_Projekt.WirtProjektdaten.SpezJahresertrag; }
             set { this.m_Projekt.WirtProjektdaten.SpezJahresertrag = value; }
+        }
+
+        /// <summary>der Anlagentyp (Projektdaten.Anlagentyp)</summary>
+        public Anlagentyp Anlagentyp
+        {
+            get { return this.m_Projekt.WirtProjektdaten.Anlagentyp; }
+            set { this.m_Projekt.WirtProjektdaten.Anlagentyp = value; }
+        }
+
+        /// <summary>das Jahr der Inbetriebnahme (Projektdaten.InbetriebnahmeJahr)</summary>
+        public int InbetriebnahmeJahr
+        {
+            get { return this.m_Projekt.WirtProjektdaten.InbetriebnahmeJahr; }
+            set { this.m_Projekt.WirtProjektdaten.InbetriebnahmeJahr = value; }
+        }
+
+        /// <summary>das Jahr der Inbetriebnahme (InbetriebnahmeJahr)</summary>
+        public int Jahr
+        {
+            get { return this.InbetriebnahmeJahr; }
+            set { this.InbetriebnahmeJahr = value; }
+        }
+
+        /// <summary>der Monat der Inbetriebnahme, 1 bis 12 (Projektdaten.InbetriebnahmeMonat)</summary>
+        public int Monat
+        {
+            get { return this.m_Projekt.WirtProjektdaten.InbetriebnahmeMonat; }
+            set { this.m_Projekt.WirtProjektdaten.InbetriebnahmeMonat = value; }
+        }
+
+        /// <summary>die Nutzungsdauer in Jahren (Projektdaten.Nutzungsdauer)</summary>
+        public int Nutzungsdauer
+        {
+            get { return this.m_Projekt.WirtProjektdaten.Nutzungsdauer; }
+            set { this.m_Projekt.WirtProjektdaten.Nutzungsdauer = value; }
+        }
+
+        /// <summary>die Investitionssumme (pauschale Gesamtsumme der Investitionskosten der Finanzierung)</summary>
+        public decimal Investitionssumme
+        {
+            get { return this.m_Projekt.WirtFinanzierung.Investitionskosten.GesamtsummePauschal; }
+            set { this.m_Projekt.WirtFinanzierung.Investitionskosten.GesamtsummePauschal = value; }
+        }
+
+        /// <summary>der Eigenverbrauchsanteil in Prozent (Projekt.getStrom: DirektverbrauchsQuote)</summary>
+        public decimal Eigenverbrauch
+        {
+            get { return this.m_Projekt.getStrom().DirektverbrauchsQuote; }
+            set { this.m_Projekt.getStrom().DirektverbrauchsQuote = value; }
         }
 
         public void setAnlagenleistung(decimal p_Leistung_kWp)

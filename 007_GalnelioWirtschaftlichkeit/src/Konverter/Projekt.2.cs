@@ -50,6 +50,13 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             get { return this.getAnlage(); }
         }
 
+        /// <summary>die Laufzeit der Berechnung in Jahren (Nutzungsdauer der Anlage)</summary>
+        public int Laufzeit
+        {
+            get { return this.getAnlage().Nutzungsdauer; }
+            set { this.getAnlage().Nutzungsdauer = value; }
+        }
+
         /// <summary>die Finanzierung (WirtFinanzierung), angelegt beim ersten Zugriff</summary>
         public Finanzierung getFinanzierung()
         {
