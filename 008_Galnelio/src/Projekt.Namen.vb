@@ -540,6 +540,21 @@ Partial Public Class Projekt
         Wirtschaftlichkeit = CType(p_WirtProjekt, Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
     End Sub
 
+    ''' <summary>Die Wirtschaftlichkeitsdaten des Projekts (Wirtschaftlichkeit), wie die Wirtschaftlichkeitsseite sie liest und speichert.</summary>
+    Public Property Wirtschaftlichkeitsdaten() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Get
+            Return Wirtschaftlichkeit
+        End Get
+        Set(value As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
+            Wirtschaftlichkeit = value
+        End Set
+    End Property
+
+    ''' <summary>Die DC-Leistung der Anlage in kWp (Anlagenleistung_kWp: die Module aller Dächer).</summary>
+    Public Function getDcAnlagengroesse() As Double
+        Return Anlagenleistung_kWp
+    End Function
+
 #End Region
 
 #Region "AC-Anschlussplan"

@@ -9,7 +9,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
     /// Holds one plant's yearly operating costs. The class implements IXmlSerializable and
     /// ICopyable only by its region names, not by declaration.
     /// </summary>
-    public class Betriebskosten
+    public partial class Betriebskosten
     {
         #region _____________________ Properties _______________________________
 

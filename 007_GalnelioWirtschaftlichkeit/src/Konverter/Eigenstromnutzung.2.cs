@@ -39,5 +39,65 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         {
             this.PreissteigerungNetzbezugsstrom = p_Strompreissteigerung;
         }
+
+        /// <summary>die Eigenstromnutzung ist aktiv (Direktverbrauch)</summary>
+        public Typ.JaNeinTyp Aktiv
+        {
+            get { return this.Direktverbrauch ? Typ.JaNeinTyp.Ja : Typ.JaNeinTyp.Nein; }
+            set { this.Direktverbrauch = value == Typ.JaNeinTyp.Ja; }
+        }
+
+        /// <summary>das Jahr, ab dem der Strom selbst genutzt wird (DirektverbrauchJahr)</summary>
+        public int ProjektBeginn
+        {
+            get { return this.DirektverbrauchJahr; }
+            set { this.DirektverbrauchJahr = value; }
+        }
+
+        /// <summary>der Preis des Netzbezugsstroms je kWh (KostenNetzbezugsstrom)</summary>
+        public decimal Strompreis
+        {
+            get { return this.KostenNetzbezugsstrom; }
+            set { this.KostenNetzbezugsstrom = value; }
+        }
+
+        /// <summary>die Direktverbrauchsquote in Prozent (DirektverbrauchsQuote)</summary>
+        public decimal Direktverbrauchsquote
+        {
+            get { return this.DirektverbrauchsQuote; }
+            set { this.DirektverbrauchsQuote = value; }
+        }
+
+        /// <summary>die Steigerung des Netzbezugsstrompreises (PreissteigerungNetzbezugsstrom)</summary>
+        public decimal NetzbezugsstromKostensteigerung
+        {
+            get { return this.PreissteigerungNetzbezugsstrom; }
+            set { this.PreissteigerungNetzbezugsstrom = value; }
+        }
+
+        /// <summary>die Direktvermarktungsquote in Prozent (DirektvermarktungsQuote)</summary>
+        public decimal Direktvermarktung
+        {
+            get { return this.DirektvermarktungsQuote; }
+            set { this.DirektvermarktungsQuote = value; }
+        }
+
+        /// <summary>die Quoten (Direktverbrauch, Direktvermarktung) werden eingegeben</summary>
+        public bool QuotenAktiv { get; set; }
+
+        public decimal Grundpreis { get; set; }
+
+        /// <summary>der Eigenverbrauchsanteil als Bruchteil (0,3 für 30 %)</summary>
+        public decimal Eigenverbrauchsanteil { get; set; }
+
+        public decimal EEGUmlageProzent { get; set; }
+
+        /// <summary>der Abschlag der Direktvermarktung als Bruchteil</summary>
+        public decimal Direktvermarktungsabschlag { get; set; }
+
+        public decimal Jahresverbrauch { get; set; }
+
+        /// <summary>die Anlage fällt unter das EEG</summary>
+        public bool EEG_Anlage { get; set; }
     }
 }

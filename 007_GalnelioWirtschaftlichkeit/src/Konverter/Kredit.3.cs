@@ -18,5 +18,27 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             }
             this.GetVariante().Nominalzins = p_Zinssatz;
         }
+
+        /// <summary>der Zinssatz: Nominalzins der gewählten Variante (0 ohne Variante)</summary>
+        public decimal Zinssatz
+        {
+            get { return this.GetVariante() == null ? 0M : this.GetVariante().Nominalzins; }
+            set { this.setZinssatz(value); }
+        }
+
+        /// <summary>die gewählte Auszahlungsvariante (Index in der Variantenliste)</summary>
+        public void SetAuszahlung(int p_Variante)
+        {
+            this.Variante = p_Variante;
+        }
+
+        /// <summary>der Kreditgeber, wie die Finanzierungsseite ihn zeigt</summary>
+        public object Kreditgeber { get; set; }
+
+        /// <summary>die Nebenkosten des Kredits</summary>
+        public decimal KreditnebenKosten { get; set; }
+
+        /// <summary>die voraussichtliche Kreditsumme (Anteil an der Investitionssumme)</summary>
+        public decimal VoraussichtlicheKreditsumme { get; set; }
     }
 }

@@ -41,5 +41,14 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
         /// <summary>die Kondition hat eine tilgungsfreie Anlaufzeit</summary>
         public bool TilgungsfreiePeriode { get; set; }
+
+        /// <summary>der Text der Kondition in Listen (Bezeichnung)</summary>
+        public string Text
+        {
+            get { return this.Bezeichnung; }
+        }
+
+        /// <summary>der höchste Anteil der Investition in Prozent, den die Kondition finanziert</summary>
+        public decimal MaximalerAnteil { get; set; } = 100M;
     }
 }

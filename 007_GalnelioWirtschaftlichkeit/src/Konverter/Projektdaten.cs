@@ -10,7 +10,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
   /// <summary>
   /// Speichert die Projektbezogenen Daten für eine Berechnung
   /// </summary>
-  public class Projektdaten
+  public partial class Projektdaten
   {
     private Anlagentyp m_Anlagentyp;
     private decimal m_Anlagengroesse;

@@ -9,7 +9,7 @@ using evDataDepreciationType = Galnelio.Wirtschaftlichkeit.Data.DepreciationType
 
 namespace Galnelio.Wirtschaftlichkeit.Konverter
 {
-    public class Steuer
+    public partial class Steuer
     {
         #region Variablen
 
