@@ -61,13 +61,6 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             set { this.KostenNetzbezugsstrom = value; }
         }
 
-        /// <summary>die Direktverbrauchsquote in Prozent (DirektverbrauchsQuote)</summary>
-        public decimal Direktverbrauchsquote
-        {
-            get { return this.DirektverbrauchsQuote; }
-            set { this.DirektverbrauchsQuote = value; }
-        }
-
         /// <summary>die Steigerung des Netzbezugsstrompreises (PreissteigerungNetzbezugsstrom)</summary>
         public decimal NetzbezugsstromKostensteigerung
         {
