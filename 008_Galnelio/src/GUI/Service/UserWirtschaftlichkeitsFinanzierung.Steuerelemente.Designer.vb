@@ -130,5 +130,47 @@ Namespace GUI.Service
         Friend WithEvents VergütungInEuro3 As New Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents VergütungInProzent2 As New Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents VergütungInProzent3 As New Galnelio.Controls.TextBoxMaskedLanguage
+
+        ' Die Eingaben der Sonderabschreibung, die der Code ein- und ausblendet und liest.
+        Friend WithEvents LabelSonderabschreibungSatz As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownSonderabschreibungSatz As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelSonderabschreibungBetrag As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownSonderabschreibungBetrag As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelSonderabschreibungBetragEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSonderabschreibungJahre As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownSonderabschreibungJahre As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelSonderabschreibungJahreEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSonderabschreibungBeginn As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownSonderabschreibungBeginn As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelSonderabschreibungBeginnEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSonderabschreibungVerteilung As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents ComboBoxSonderabschreibungVerteilung As New Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents LabelSonderabschreibungVerteilungInfo As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSonderabschreibungHinweis As New Galnelio.Controls.LabelLanguage
+        ' Die Abschreibung und der Steuersatz, deren Zeilen der Code verschiebt.
+        Friend WithEvents LabelAbschreibungsart As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents ComboBoxAbschreibungsart As New Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents NumericUpDownAbschreibungsdauer As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelAbschreibungsdauerEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelRestwert As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents NumericUpDownRestwert As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents LabelRestwertEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSteuersatz As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelSteuersatzEinheit As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents numericEinkommensteuer As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents numericHebesatz As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents numericMesszahl As New Galnelio.Controls.NumericUpDown
+        ' Die Summen der Finanzierung (Investition, Eigen- und Fremdkapital, Rendite).
+        Friend WithEvents GroupBoxInvestition As New Galnelio.Controls.GroupBoxLanguage
+        Friend WithEvents GroupBoxFinanzierung As New Galnelio.Controls.GroupBoxLanguage
+        Friend WithEvents textInvestitionssumme As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents textReduzierteInvestition As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents textEigenkapital As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents textFremdkapital As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents textrestEK As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents textYieldBruttoYield As New Galnelio.Controls.TextBoxMaskedLanguage
+        ' Die Ertragsprognose bei Eigenverbrauch.
+        Friend WithEvents tbErtraegeDirekt As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents labErtragsprognosePMA As New Galnelio.Controls.LabelLanguage
     End Class
 End Namespace
