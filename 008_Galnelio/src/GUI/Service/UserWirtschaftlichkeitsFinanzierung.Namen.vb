@@ -8,6 +8,23 @@ Namespace GUI.Service
             Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_obj)
         End Sub
 
+        ''' <summary>Zeigt ein Objekt im Statusmonitor, als von p_sender kommend (EventHandling.setStatusMonitorSub).</summary>
+        Private Sub setStatus(ByVal p_sender As Object, ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(p_sender, p_obj)
+        End Sub
+
+        ''' <summary>Zeigt einen Text im Statusmonitor, in der Farbe und Anzeige der Hinweise dieser Seite (STANDARD, NOTALWAYS).</summary>
+        Private Sub setStatus(ByVal p_sender As Object, ByVal p_Text As String)
+            setStatus(p_sender, New Galnelio.Controls.StatusMonitor.Objekt(p_Text, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+        End Sub
+
+        ''' <summary>Diese Seite als Absender ihrer Statusmeldungen.</summary>
+        Private ReadOnly Property objWirtschaftlichkeitsFinanzierung As UserWirtschaftlichkeitsFinanzierung
+            Get
+                Return Me
+            End Get
+        End Property
+
     End Class
 
 End Namespace
