@@ -8,7 +8,7 @@ Imports Galnelio.Controls
 #End Region ' Imports
 
 Partial Public Class FrmKreditkonditionen
-    Inherits Galnelio.Forms.FrmBase
+    Inherits FrmBase
 
 #Region "Felder"
 
