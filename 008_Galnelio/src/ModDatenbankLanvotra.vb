@@ -12,6 +12,10 @@ Module ModDatenbankLanvotra
     ''' <summary>Schlüssel der Kategorie der Befestiger im Trapezblech (Niederdruck-BFM), als Artikelnummer der BefestigungselementBfmTrapez.</summary>
     Public Const KATEGORIE_SCHRAUBEN_AP_NIEDERDRUCK_BFM As String = "KATEGORIE_SCHRAUBEN_AP_NIEDERDRUCK_BFM"
 
+    ''' <summary>Textschlüssel der Fehlermeldungen der Lanvotra-Gestellberechnung (unbekannter Klemmentyp, Update laden).</summary>
+    Public Const Message_Lanvotra_Fehler_KlemmenTyp As String = "Message_Lanvotra_Fehler_KlemmenTyp"
+    Public Const Message_Lanvotra_Fehler_Updatedrunterladen As String = "Message_Lanvotra_Fehler_Updatedrunterladen"
+
     ''' <summary>
     ''' The lists are private to the module and filled lazily by their getters. They stay in memory
     ''' until reloadLanvotraDatenbanken replaces them.
