@@ -555,6 +555,29 @@ Partial Public Class Projekt
         Return Anlagenleistung_kWp
     End Function
 
+    ''' <summary>
+    ''' Der Strompreis des Netzbezugs in ct/kWh, aus den Wirtschaftlichkeitsdaten (Eigenstromnutzung,
+    ''' in Euro/kWh); ohne Wirtschaftlichkeitsdaten deren Vorgabe.
+    ''' </summary>
+    Public Function getStrompreis() As Decimal
+        Return getWirtschaftlichkeitOderVorgabe().getStrom().KostenNetzbezugsstrom * 100D
+    End Function
+
+    ''' <summary>Die Einspeisevergütung in ct/kWh, aus den Wirtschaftlichkeitsdaten (manuelle Vergütung der Projektdaten, in Euro/kWh).</summary>
+    Public Function getEinspeiseverguetung() As Decimal
+        Return getWirtschaftlichkeitOderVorgabe().SolarCheckBasisdaten.EinspeiseverguetungManuell * 100D
+    End Function
+
+    ''' <summary>True, wenn der Strom ganz eingespeist wird: die Wirtschaftlichkeitsdaten sehen keinen Direktverbrauch vor.</summary>
+    Public Function getIstVolleinspeisung() As Boolean
+        Return Not getWirtschaftlichkeitOderVorgabe().getStrom().Direktverbrauch
+    End Function
+
+    Private Function getWirtschaftlichkeitOderVorgabe() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        If Wirtschaftlichkeit Is Nothing Then Return New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Return Wirtschaftlichkeit
+    End Function
+
 #End Region
 
 #Region "AC-Anschlussplan"
