@@ -11,11 +11,11 @@ Namespace GUI.Service
             chkDirektverbrauch.Checked = p_Projekt.WirtEigenstromnutzung.Direktverbrauch
             ' Fills the start year choices from the commissioning year and runtime before the
             ' other fields are set.
-            SetStartJahre(p_Projekt.WirtProjektdaten.InbetriebnahmeJahr, p_Projekt.WirtProjektdaten.Nutzungsdauer)
+            SetzeComboStartJahr(p_Projekt.WirtProjektdaten.InbetriebnahmeJahr, p_Projekt.WirtProjektdaten.Nutzungsdauer)
             If p_Projekt.WirtEigenstromnutzung.Personenidentitaet = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Ja Then
-                SetPersonenidentitaet(True)
+                SetzeComboPersonenidentitaet(True)
             Else
-                SetPersonenidentitaet(False)
+                SetzeComboPersonenidentitaet(False)
             End If
             txtEinmaligeKosten.Text = CStr(p_Projekt.WirtEigenstromnutzung.EinmaligeKosten)
             txtRegelmaessigeKosten.Text = CStr(p_Projekt.WirtEigenstromnutzung.RegelmaessigeKosten)
