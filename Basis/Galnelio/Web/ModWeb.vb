@@ -64,6 +64,76 @@ Namespace Galnelio.Web
         End Function
 
         ''' <summary>
+        ''' Die Programmversion, die der Server für das Produkt nennt (Adresse "version" mit dem Parameter
+        ''' "produkt", relativ zur Einstellung ServerAdresse); eine leere Version (0.0), wenn der Server
+        ''' nicht erreichbar ist oder keine Version nennt. Der Aufrufer liest die leere Version als
+        ''' "kein Update".
+        ''' </summary>
+        Public Function getVersion(ByVal p_Produktname As String) As Version
+            Dim l_Parameter As New Hashtable
+            l_Parameter.Add("produkt", p_Produktname)
+            Dim l_Antwort As String = String.Empty
+            Try
+                l_Antwort = getHTTPResponse(getUrl("version", l_Parameter), Nothing, Nothing, Nothing, False, "", "", 0, False)
+            Catch ex As Exception
+                Return New Version()
+            End Try
+            Dim l_Version As Version = Nothing
+            If Version.TryParse(If(l_Antwort, String.Empty).Trim(), l_Version) Then Return l_Version
+            Return New Version()
+        End Function
+
+        ''' <summary>
+        ''' Lädt die Datei unter p_Url (relativ zur Einstellung ServerAdresse, wenn nicht absolut) nach
+        ''' p_Ziel. Gibt 0 zurück, wenn die Datei geladen ist (oder schon da ist und nicht überschrieben
+        ''' werden soll), 1 bei einem Fehler und 2, wenn p_Abbrechen während des Ladens True meldet (die
+        ''' angefangene Datei wird dann gelöscht). p_Fortschritt erhält den Fortschritt in Prozent, wenn
+        ''' der Server die Länge nennt.
+        ''' </summary>
+        Public Function downloadFileViaHTTP(ByVal p_Url As String,
+                                            ByVal p_Ziel As String,
+                                            Optional ByVal p_Abbrechen As Func(Of Boolean) = Nothing,
+                                            Optional ByVal p_Fortschritt As Action(Of Integer) = Nothing,
+                                            Optional ByVal p_Ueberschreiben As Boolean = True,
+                                            Optional ByVal p_Benutzer As String = "",
+                                            Optional ByVal p_Passwort As String = "",
+                                            Optional ByVal p_Proxy As WebProxy = Nothing,
+                                            Optional ByVal p_Timeout_ms As Integer = 0) As Integer
+            If Not p_Ueberschreiben AndAlso IO.File.Exists(p_Ziel) Then Return 0
+            If Not Uri.IsWellFormedUriString(p_Url, UriKind.Absolute) Then
+                p_Url = New Uri(New Uri(getServerAdresse()), p_Url).ToString()
+            End If
+            Try
+                Dim l_Request As HttpWebRequest = CType(WebRequest.Create(p_Url), HttpWebRequest)
+                If p_Proxy IsNot Nothing Then l_Request.Proxy = p_Proxy
+                If Not String.IsNullOrEmpty(p_Benutzer) Then l_Request.Credentials = New NetworkCredential(p_Benutzer, p_Passwort)
+                If p_Timeout_ms > 0 Then l_Request.Timeout = p_Timeout_ms
+                Using l_Response As WebResponse = l_Request.GetResponse()
+                    Dim l_Laenge As Long = l_Response.ContentLength
+                    Dim l_Gelesen As Long = 0
+                    Dim l_Puffer(8191) As Byte
+                    Using l_Quelle As IO.Stream = l_Response.GetResponseStream(), l_Datei As New IO.FileStream(p_Ziel, IO.FileMode.Create, IO.FileAccess.Write)
+                        Do
+                            If p_Abbrechen IsNot Nothing AndAlso p_Abbrechen() Then
+                                l_Datei.Close()
+                                IO.File.Delete(p_Ziel)
+                                Return 2
+                            End If
+                            Dim l_Anzahl As Integer = l_Quelle.Read(l_Puffer, 0, l_Puffer.Length)
+                            If l_Anzahl <= 0 Then Exit Do
+                            l_Datei.Write(l_Puffer, 0, l_Anzahl)
+                            l_Gelesen += l_Anzahl
+                            If p_Fortschritt IsNot Nothing AndAlso l_Laenge > 0 Then p_Fortschritt(CInt(l_Gelesen * 100 \ l_Laenge))
+                        Loop
+                    End Using
+                End Using
+                Return 0
+            Catch ex As Exception When TypeOf ex Is WebException OrElse TypeOf ex Is IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException
+                Return 1
+            End Try
+        End Function
+
+        ''' <summary>
         ''' True, wenn eine Netzwerkverbindung eingerichtet ist (nicht, ob ein Server erreichbar ist).
         ''' </summary>
         Public Function InternetConnectionAvailableOverWinAPI() As Boolean
