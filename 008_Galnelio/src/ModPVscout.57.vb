@@ -110,7 +110,7 @@ Partial Public Module ModPVscout
         If g_projekt Is Nothing Then
             Exit Sub
         End If
-        Call func.Invoke(g_projekt.getProjektAllgemein, g_projekt.getProject)
+        Call func.Invoke(g_projekt.DruckAuswahl, g_projekt.DruckeTypDatumFuerAusdrucke)
     End Sub
 
 
