@@ -127,6 +127,12 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter.Typ
 
         public InstallationType Typ { get; private set; }
 
+        /// <summary>die Anlagenart der Vergütungsrechnung (Typ), wie die Wirtschaftlichkeitsseite sie umwandelt</summary>
+        public static explicit operator InstallationType(Anlagentyp p_Anlagentyp)
+        {
+            return p_Anlagentyp.Typ;
+        }
+
         protected override IEnumerable<Anlagentyp> Werte
         {
             get { return new[] { AufGebaeude, Freiflaeche, Laermschutzwand }; }
