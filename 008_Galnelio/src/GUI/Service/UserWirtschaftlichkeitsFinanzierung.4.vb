@@ -136,7 +136,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
     End Sub
 
-    Public Sub ResetMe()
+    Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
 
     End Sub
 

@@ -122,7 +122,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung : Inherits Galnelio.Use
         Next
     End Sub
 
-    Public Sub setDeaktiv() Implements Galnelio.Controls.IReloadable.setDeaktiv
+    Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
         Me.Cursor = Cursors.WaitCursor
         ' Layout is suspended so the removals do not lay out one by one. ResumeLayout(False) does
         ' not force an immediate layout.
