@@ -12,7 +12,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
 
     Private Sub buQuicktipErtragssteuer_Click(sender As System.Object, e As System.EventArgs)
-        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_IXDALIN_ERTRAGSSTEUER, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_BOSCH_ERTRAGSSTEUER, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
     End Sub
 
     Private Function GetSelektierterMonat() As Integer
@@ -22,10 +22,10 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
 
     Private Sub buQuicktipBetriebskostenIxdalin_Click(sender As System.Object, e As System.EventArgs)
-        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_IXDALIN_BETRIEBSKOSTEN, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_BOSCH_BETRIEBSKOSTEN, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
     End Sub
     Private Sub buQuicktipReparaturueckstellungIxdalin_Click(sender As System.Object, e As System.EventArgs)
-        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_IXDALIN_REPARATURRUECKSTELLUNG, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+        AttachToMonitor(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TOOLTIP_WS_BOSCH_REPARATURRUECKSTELLUNG, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
     End Sub
 
 
