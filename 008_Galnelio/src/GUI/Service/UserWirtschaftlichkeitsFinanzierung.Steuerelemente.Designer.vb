@@ -172,5 +172,20 @@ Namespace GUI.Service
         ' Die Ertragsprognose bei Eigenverbrauch.
         Friend WithEvents tbErtraegeDirekt As New Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents labErtragsprognosePMA As New Galnelio.Controls.LabelLanguage
+
+        ' Die Felder der Fremd- und Eigenkapitalanteile, der Umsatzsteuer, der Steuerprüfung und der Hinweise, die der Code liest, setzt und ein- und ausblendet.
+        Friend WithEvents LabelEN_Kapital As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents LabelNK_MWStNr As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents TextBoxNK_MWStNr As New Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents LabelNK_Steuermert As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents CheckBoxAnerkennungEmpfaenger As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents NudUmsatzsteuersatz As New Galnelio.Controls.NumericUpDown
+        Friend WithEvents ctrcmbwirtschaftlichkeitinvestitionenUmsatzsteuer As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Friend WithEvents checkRestFremdkapital As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkSteuern As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents comboRechtsform As New Galnelio.Controls.ComboBoxLanguage
+        Friend WithEvents cbEigenverbrauch As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents labWartungenPMA As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents lbZusatzrenditeZumEEG_AfA_Neu2009 As New Galnelio.Controls.LabelLanguage
     End Class
 End Namespace
