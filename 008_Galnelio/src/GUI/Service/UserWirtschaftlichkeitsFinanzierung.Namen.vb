@@ -18,6 +18,16 @@ Namespace GUI.Service
             setStatus(p_sender, New Galnelio.Controls.StatusMonitor.Objekt(p_Text, Galnelio.Controls.StatusMonitor.Farbe.STANDARD, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
         End Sub
 
+        ''' <summary>Zeigt eine Meldung dieser Seite im Statusmonitor.</summary>
+        Private Sub AddObjekt(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+            setStatus(Me, p_obj)
+        End Sub
+
+        ''' <summary>Nimmt eine Meldung dieser Seite aus dem Statusmonitor (EventHandling.resetStatusMonitorSub).</summary>
+        Private Sub RemoveObjekt(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_obj)
+        End Sub
+
         ''' <summary>Diese Seite als Absender ihrer Statusmeldungen.</summary>
         Private ReadOnly Property objWirtschaftlichkeitsFinanzierung As UserWirtschaftlichkeitsFinanzierung
             Get
