@@ -60,12 +60,12 @@ Partial Public Class UserPVSpeicherErgebnis
                         Me.txtMaximalArbeit.Text = ProcentString(Me.m_KombinationMitAkkuList(Me.m_index).A_max_Jahr)
                         ' Only the first wiring is checked. Without compatible storage, the yearly
                         ' values are replaced by ErrorString.
-                        If m_KombinationMitAkkuList(Me.m_index).getVerschaltungen(False)(0).KombinierbarePvSpeicher.Count = 0 Then
+                        If m_KombinationMitAkkuList(Me.m_index).getVerschaltungen(False)(0).Wechselrichter.KombinierbarePvSpeicher.Count = 0 Then
                             Me.txtMaximalArbeit.Text = ErrorString
                         End If
 
                         Me.txtMaximaleAuslastung.Text = ProcentString(Me.m_KombinationMitAkkuList(Me.m_index).A_max_Jahr_Auslastung)
-                        If m_KombinationMitAkkuList(Me.m_index).getVerschaltungen(False)(0).KombinierbarePvSpeicher.Count = 0 Then
+                        If m_KombinationMitAkkuList(Me.m_index).getVerschaltungen(False)(0).Wechselrichter.KombinierbarePvSpeicher.Count = 0 Then
                             Me.txtMaximaleAuslastung.Text = ErrorString
                         End If
 
