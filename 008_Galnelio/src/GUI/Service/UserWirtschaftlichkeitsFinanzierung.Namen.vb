@@ -28,6 +28,11 @@ Namespace GUI.Service
             Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_obj)
         End Sub
 
+        ''' <summary>Das Hauptfenster, dem die Dialoge dieser Seite gehören.</summary>
+        Private Function getMain() As System.Windows.Forms.Form
+            Return ModPVscout.g_dlgMain
+        End Function
+
         ''' <summary>Diese Seite als Absender ihrer Statusmeldungen.</summary>
         Private ReadOnly Property objWirtschaftlichkeitsFinanzierung As UserWirtschaftlichkeitsFinanzierung
             Get
