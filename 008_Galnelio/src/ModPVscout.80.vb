@@ -103,7 +103,7 @@ Partial Public Module ModPVscout
 	End Function
 
 	Friend Function skaliereLaastgang(b As Object, the_jahresertrag As Double) As Object
-		Return Galnelio.Berechnung.Elektrik.LastgangFunktionen.bearbeiteLastgang(CType(b, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data), the_jahresertrag)
+		Return CType(b, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data).skalieren(the_jahresertrag)
 	End Function
 
 	Friend Function checkhybridWR(b As Object) As Boolean
