@@ -80,7 +80,11 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
         public decimal Grundpreis { get; set; }
 
-        /// <summary>der Eigenverbrauchsanteil als Bruchteil (0,3 für 30 %)</summary>
+        /// <summary>
+        /// der Eigenverbrauchsanteil des Eingabefelds der Eigenverbrauchsgruppe als Bruchteil (0,3 für
+        /// 30 %), gehalten; die Direktverbrauchsquote in Prozent, die setEigenverbrauchsanteil setzt
+        /// und mit der gerechnet wird, ist DirektverbrauchsQuote
+        /// </summary>
         public decimal Eigenverbrauchsanteil { get; set; }
 
         public decimal EEGUmlageProzent { get; set; }
