@@ -26,6 +26,20 @@ Namespace Galnelio.Auslegung.Anschlussklemme
                 Return PVModul
             End Get
         End Property
+
+        ''' <summary>Module je Strang der Klemme, wie der DC-Plan einen Wechselrichtereingang liest.</summary>
+        Public ReadOnly Property AnzahlModule As Integer
+            Get
+                Return AnzModuleProString
+            End Get
+        End Property
+
+        ''' <summary>Die Stränge an der Klemme (ein Wechselrichtereingang, eine Stranggruppe).</summary>
+        Public ReadOnly Property AnzahlStraenge As Integer
+            Get
+                Return AnzStrings
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -34,6 +34,13 @@ Namespace Galnelio.Auslegung.Stufe
                 Return Anzahl
             End Get
         End Property
+
+        ''' <summary>Der Artikel der Stufe, wie die Standardverkabelung prüft, ob die Stufe besteht.</summary>
+        Public ReadOnly Property Wert As Object
+            Get
+                Return Freischalter
+            End Get
+        End Property
     End Class
 
 End Namespace
