@@ -33,7 +33,7 @@ Partial Public Class Verschaltung : Implements System.Xml.Serialization.IXmlSeri
             ' DirectCast throws InvalidCastException if Wechselrichter is not an
             ' Artikel.Wechselrichter.
             For Each _MPPT As [Interface].Elektrik.IMPPTracker In DirectCast(Me.Wechselrichter, Artikel.Wechselrichter).ListMPPTracker
-                For modulnummer = 0 To _MPPT.AnzahlStraenge - 1
+                For modulnummer = 0 To _MPPT.AnzahlStringsangeschlossen - 1
 
                     ' Adds one entry per string, holding its tracker's index. For example,
                     ' trackers with 2 and 3 strings give [0,0,1,1,1].

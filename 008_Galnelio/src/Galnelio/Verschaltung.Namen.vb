@@ -64,6 +64,103 @@ Partial Public Class Verschaltung
         End If
     End Sub
 
+    ' Die Stufen und Werte unter den Namen, unter denen Auslegung, Ausdruck und Kombination sie lesen.
+
+    ''' <summary>Die Verschaltung, wie sie gerade steht (die Tabelle der Auslegung nimmt eine Kopie davon).</summary>
+    Public ReadOnly Property Debuginfo As Verschaltung
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Private m_InitialStrings As Double = -1
+
+    ''' <summary>
+    ''' Die Stränge, mit denen die Verschaltung in die Tabelle der Auslegung geht; ungesetzt die
+    ''' angeschlossenen Stränge.
+    ''' </summary>
+    Public Property InitialStrings As Double
+        Get
+            If m_InitialStrings < 0 Then
+                If m_arrAnschlussklemmen Is Nothing Then Return 0
+                Return m_arrAnschlussklemmen.getAnzahlStraenge()
+            End If
+            Return m_InitialStrings
+        End Get
+        Set(value As Double)
+            m_InitialStrings = value
+        End Set
+    End Property
+
+    Public Property DCFreischalter As Galnelio.Stufe.Freischalter
+        Get
+            Return DCFreischalterStufe
+        End Get
+        Set(value As Galnelio.Stufe.Freischalter)
+            DCFreischalterStufe = value
+        End Set
+    End Property
+
+    Public Property StufeYStecker1 As Galnelio.Stufe.YStecker
+        Get
+            Return m_YSteckerStufe
+        End Get
+        Set(value As Galnelio.Stufe.YStecker)
+            m_YSteckerStufe = value
+        End Set
+    End Property
+
+    Public Property Modulverteiler1 As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe1
+        End Get
+        Set(value As Galnelio.Stufe.Modulverteiler)
+            m_ModulverteilerStufe1 = value
+        End Set
+    End Property
+
+    Public Property Modulverteiler2 As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe2
+        End Get
+        Set(value As Galnelio.Stufe.Modulverteiler)
+            m_ModulverteilerStufe2 = value
+        End Set
+    End Property
+
+    Public ReadOnly Property MV1 As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe1
+        End Get
+    End Property
+
+    Public ReadOnly Property MV2 As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe2
+        End Get
+    End Property
+
+    ''' <summary>Die Modulverteiler der ersten Stufe.</summary>
+    Public ReadOnly Property Stufe1 As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe1
+        End Get
+    End Property
+
+    ''' <summary>Das Modul der Verschaltung; sie hat einen Modultyp, so trägt jeder Tracker und jedes Dach dasselbe.</summary>
+    Public Function getPVModul(Optional ByVal p_Index As Integer = 0) As Artikel.PVModul
+        Return getPVModulAnMPPT(p_Index)
+    End Function
+
+    ''' <summary>
+    ''' Gültig ist eine Verschaltung, deren Wechselrichter und Module gesetzt sind und an deren
+    ''' Anschlussklemmen Stränge liegen.
+    ''' </summary>
+    Public Function istVerschaltungGueltig() As Boolean
+        If Me.Wechselrichter Is Nothing OrElse Me.PVModul Is Nothing OrElse m_arrAnschlussklemmen Is Nothing Then Return False
+        Return m_arrAnschlussklemmen.getAnzahlStraenge() > 0
+    End Function
+
 End Class
 
 

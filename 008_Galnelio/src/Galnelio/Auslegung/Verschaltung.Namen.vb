@@ -479,6 +479,11 @@ Namespace Galnelio.Auslegung
         Public Function copy() As Verschaltung
             Return DirectCast(Me.MemberwiseClone(), Verschaltung)
         End Function
+        ''' <summary>Die Verschaltung je MPP-Tracker (Modul, Lage, Strangkonfiguration).</summary>
+        Public Property TrackerVerschaltung As New Galnelio.Auslegung.TrackerVerschaltung
+
+        ''' <summary>Die Auslegungszeile zeichnet bei gesetztem Wert die Variante mit Y-Stecker (doPaintVerschaltung).</summary>
+        Public Property NurWechselrichter As Boolean
     End Class
 
 End Namespace
