@@ -337,7 +337,7 @@ Partial Public Class Verschaltung
         If Me.Stufe1 Is Nothing Then
             Return 0
         End If
-        Return Me.Stufe1.AnzahlElemente
+        Return Me.Stufe1.Anzahl
     End Function
 
 End Class

@@ -7,13 +7,6 @@ Namespace Galnelio.Stufe
             Me.Anzahl += p_Anzahl
         End Sub
 
-        ''' <summary>Die Teile der Stufe (die Verschaltung zählt so die Elemente der ersten Stufe).</summary>
-        Public ReadOnly Property AnzahlElemente As Integer
-            Get
-                Return Me.Anzahl
-            End Get
-        End Property
-
     End Class
 
 End Namespace
