@@ -204,10 +204,10 @@ Partial Public Class Verschaltung
                     ' 2 strings add 2 + 2 = 4, which makes 2 Y-connectors. Every term is even, so
                     ' the halving below is always exact.
                     For Each anschlussklemme As Global.Datentypen.Anschlussklemme In Me.Anschlussklemmen.ToArray()
-                        If anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzStrings Mod 2 = 0 Then
-                            anzStraengeYST += anschlussklemme.AnzStrings
-                        ElseIf anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzStrings > 0 Then
-                            anzStraengeYST += anschlussklemme.AnzStrings - 1
+                        If anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzahlStrings Mod 2 = 0 Then
+                            anzStraengeYST += anschlussklemme.AnzahlStrings
+                        ElseIf anschlussklemme IsNot Nothing AndAlso anschlussklemme.AnzahlStrings > 0 Then
+                            anzStraengeYST += anschlussklemme.AnzahlStrings - 1
                         End If
                     Next
 

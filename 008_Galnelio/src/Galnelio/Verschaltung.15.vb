@@ -127,7 +127,7 @@ Partial Public Class Verschaltung
     ''' </summary>
     Private ReadOnly Property IVerschaltung_Wechselrichter As [Interface].Strangverschaltung.IWechselrichter Implements [Interface].Strangverschaltung.IVerschaltung.Wechselrichter
         Get
-            Return Me.m_Analyse_Out_Wechselrichter
+            Return Me.m_Wechselrichter
         End Get
     End Property
 

@@ -161,6 +161,30 @@ Partial Public Class Verschaltung
         Return m_arrAnschlussklemmen.getAnzahlStraenge() > 0
     End Function
 
+    ''' <summary>
+    ''' Die Grenzwerte der Auslegung, an denen die Suche nach Freischaltern und Modulverteilern misst:
+    ''' die Modultemperaturen des Standorts des Projekts (MinTemperatur für die Leerlaufspannung,
+    ''' MaxTemperatur für den Strom).
+    ''' </summary>
+    Private Shared ReadOnly Property Grenzwerte As Galnelio.Standort.Standort
+        Get
+            Return g_projekt.Standort
+        End Get
+    End Property
+
+    ''' <summary>Die MPP-Spannung des Moduls p_Modul bei der Temperatur und Einstrahlung (PVModul.calcVmpp).</summary>
+    Private Shared Function calcVmpp(ByVal p_Modul As Artikel.PVModul, ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, ByVal p_Einstrahlungsabhaengig As Boolean) As Decimal
+        Return p_Modul.calcVmpp(p_Temperatur_grad, p_Einstrahlung_W_pro_qm, p_Einstrahlungsabhaengig)
+    End Function
+
+    ''' <summary>Die Stränge, die an der Anschlussklemme p_Klemme schon liegen (0 ohne Klemme).</summary>
+    Private Function getAnzahlReststrings(ByVal p_Klemme As Integer) As Integer
+        If m_arrAnschlussklemmen Is Nothing Then Return 0
+        Dim klemme As Global.Datentypen.Anschlussklemme = m_arrAnschlussklemmen.gib_Klemme(p_Klemme)
+        If klemme Is Nothing Then Return 0
+        Return klemme.AnzahlStrings
+    End Function
+
 End Class
 
 
