@@ -248,6 +248,19 @@ Namespace Datentypen
         Private m_AnzModuleProString As Integer
         Private m_Mppt As Integer
 
+        ' Die Strangzuordnung der Verschaltung liest Stränge und Module je Strang unter diesen Namen.
+        Public ReadOnly Property Strangzahl() As Integer
+            Get
+                Return m_AnzStrings
+            End Get
+        End Property
+
+        Public ReadOnly Property ModulanzahlJeStrang() As Integer
+            Get
+                Return m_AnzModuleProString
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -475,6 +475,16 @@ Namespace Datentypen
         ''' <summary>
         ''' The slots as an array (an empty one without an array, so GetLength works).
         ''' </summary>
+        ''' <summary>Die Strangzuordnung: die Anschlussklemmen mit ihren Strängen und Modulen je Strang.</summary>
+        Public Function getStrangZuordnungAlsArray() As Anschlussklemme()
+            Return ToArray()
+        End Function
+
+        ''' <summary>Die Module aller Stränge der Zuordnung.</summary>
+        Public Function getGesamtmodulanzahl() As Integer
+            Return getAnzahlModule()
+        End Function
+
         Public Function ToArray() As Anschlussklemme()
             If m_arrAnschlussklemmen Is Nothing Then Return New Anschlussklemme() {}
             Return m_arrAnschlussklemmen

@@ -185,6 +185,28 @@ Partial Public Class Verschaltung
         Return klemme.AnzahlStrings
     End Function
 
+    ''' <summary>Die Strangzuordnung der Verschaltung: ihre Anschlussklemmen mit Strängen und Modulen je Strang.</summary>
+    Public ReadOnly Property Strangzuordnung As Global.Datentypen.Anschlussklemmenliste
+        Get
+            Return m_arrAnschlussklemmen
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Strangzuordnung als Schlüssel in der Form der Verschaltungstabelle, "Zuordnung-Modulanzahl":
+    ''' je belegter Klemme "Stränge x Module je Strang", durch "_" getrennt, dann "-" und die Module
+    ''' aller Stränge (2 Stränge zu 10 und 1 zu 9 Modulen: "2x10_1x9-29"). Einstrahlung und
+    ''' Temperatur gehen nicht in den Schlüssel ein.
+    ''' </summary>
+    Public Function getStrangzuordnungVerkettetAlsString(ByVal p_arrEinstrahlung() As Integer, ByVal p_arrMittTemperatur() As Decimal) As String
+        If m_arrAnschlussklemmen Is Nothing OrElse m_arrAnschlussklemmen.getStrangZuordnungAlsArray() Is Nothing Then Return "-0"
+        Dim teile As New List(Of String)
+        For Each klemme As Global.Datentypen.Anschlussklemme In m_arrAnschlussklemmen.getStrangZuordnungAlsArray()
+            If klemme IsNot Nothing AndAlso klemme.Strangzahl * klemme.ModulanzahlJeStrang <> 0 Then teile.Add(klemme.Strangzahl & "x" & klemme.ModulanzahlJeStrang)
+        Next
+        Return String.Join("_", teile) & "-" & m_arrAnschlussklemmen.getGesamtmodulanzahl()
+    End Function
+
 End Class
 
 
