@@ -207,6 +207,44 @@ Partial Public Class Verschaltung
         Return String.Join("_", teile) & "-" & m_arrAnschlussklemmen.getGesamtmodulanzahl()
     End Function
 
+    ''' <summary>Der Modulverteiler der ersten Stufe unter dem Namen, unter dem die Suche nach Verteilern ihn setzt.</summary>
+    Public Property Modulverteilerliste As Galnelio.Stufe.Modulverteiler
+        Get
+            Return m_ModulverteilerStufe1
+        End Get
+        Set(value As Galnelio.Stufe.Modulverteiler)
+            m_ModulverteilerStufe1 = value
+        End Set
+    End Property
+
+    ''' <summary>Beendet die Suche über die Anzahl der Modulverteiler vorzeitig, wenn gesetzt.</summary>
+    Public Property DoKlemmenunabhaengierenNachtraegeliches As Boolean
+
+    Private m_MehrEingaengeAlsSysteme As Boolean
+    Private m_Aufteilung As Decimal
+
+    ''' <summary>True, wenn der Wechselrichter mehr Eingänge hat als das Projekt Systeme.</summary>
+    Public ReadOnly Property MehrEingaengeAlsSysteme As Boolean
+        Get
+            Return m_MehrEingaengeAlsSysteme
+        End Get
+    End Property
+
+    Public Sub setMehrEingaengeAlsSysteme(ByVal p_Wert As Boolean)
+        m_MehrEingaengeAlsSysteme = p_Wert
+    End Sub
+
+    ''' <summary>Die Aufteilung der Leistung: bei mehr Eingängen als Systemen die Anzahl der Eingänge.</summary>
+    Public ReadOnly Property Aufteilung As Decimal
+        Get
+            Return m_Aufteilung
+        End Get
+    End Property
+
+    Public Sub setAufteilung(ByVal p_Aufteilung As Decimal)
+        m_Aufteilung = p_Aufteilung
+    End Sub
+
 End Class
 
 
