@@ -18,6 +18,27 @@ Namespace Galnelio.Auslegung.Verkabelung
             EndIndex = p_EndIndex
         End Sub
 
+        ''' <summary>Die Station, an der die Strecken beginnen (die geteilte Instanz PV, MV1 ... WR; Nothing außerhalb der Kette).</summary>
+        Public ReadOnly Property Von As Galnelio.Typ.PerepherieIndex
+            Get
+                Return getPerepherieIndex(StartIndex)
+            End Get
+        End Property
+
+        ''' <summary>Die Station, an der die Strecken enden.</summary>
+        Public ReadOnly Property Nach As Galnelio.Typ.PerepherieIndex
+            Get
+                Return getPerepherieIndex(EndIndex)
+            End Get
+        End Property
+
+        Private Shared Function getPerepherieIndex(ByVal p_Wert As Integer) As Galnelio.Typ.PerepherieIndex
+            For Each station As Galnelio.Typ.PerepherieIndex In New Galnelio.Typ.PerepherieIndex() {Galnelio.Typ.PerepherieIndex.PV, Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.YST, Galnelio.Typ.PerepherieIndex.MV2, Galnelio.Typ.PerepherieIndex.DCF, Galnelio.Typ.PerepherieIndex.WR}
+                If station.getWert() = p_Wert Then Return station
+            Next
+            Return Nothing
+        End Function
+
         Public Sub addStrecke(ByVal p_Strecke As IStrecke)
             Strecken.Add(p_Strecke)
         End Sub
