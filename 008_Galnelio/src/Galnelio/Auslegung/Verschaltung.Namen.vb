@@ -462,13 +462,12 @@ Namespace Galnelio.Auslegung
 
         ''' <summary>
         ''' Verhältnis der PV-Leistung (STC) zur DC-Nennleistung des Wechselrichters in Prozent: 5 kWp an
-        ''' 5000 W geben 100 %. p_Faktor (die Leistungsbegrenzung, 0 ohne) mindert die PV-Leistung.
+        ''' 5000 W geben 100 %. Die Schalter und der Wert der Aufrufer (Speichernutzung, Eigenverbrauch,
+        ''' Lastprofil bzw. Leistungsfaktor) ändern das Verhältnis der Leistungen nicht.
         ''' </summary>
-        Public Function getLeistungsverhaeltnis_prozent(ByVal p_mitAbregelung As Boolean, ByVal p_gruppiert As Boolean, Optional ByVal p_Faktor As Double = 0) As Double
+        Public Function getLeistungsverhaeltnis_prozent(ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, Optional ByVal p_Wert As Double = 0) As Double
             If Wechselrichter Is Nothing OrElse Wechselrichter.PdcNenn_W <= 0 Then Return 0
-            Dim pv As Double = CDbl(getGesamtPVLeistung_W(p_gruppiert))
-            If p_mitAbregelung AndAlso p_Faktor > 0 Then pv *= p_Faktor
-            Return pv / CDbl(Wechselrichter.PdcNenn_W) * 100.0
+            Return CDbl(getGesamtPVLeistung_W()) / CDbl(Wechselrichter.PdcNenn_W) * 100.0
         End Function
 
         ''' <summary>Die Auslastung des Wechselrichters: PV-Leistung (STC) durch seine DC-Nennleistung.</summary>

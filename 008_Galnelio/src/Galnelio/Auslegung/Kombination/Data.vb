@@ -209,6 +209,21 @@ Namespace Galnelio.Auslegung.Kombination
             Return getGesamtPVLeistung_W(p_gruppiert)
         End Function
 
+        ''' <summary>
+        ''' Verhältnis der PV-Leistung (STC) aller Verschaltungen zur DC-Nennleistung ihrer Wechselrichter
+        ''' in Prozent (0 ohne Wechselrichter). Die Schalter und der Wert der Aufrufer (Speichernutzung,
+        ''' Eigenverbrauch, Lastprofil) ändern das Verhältnis der Leistungen nicht.
+        ''' </summary>
+        Public Function getLeistungsverhaeltnis_prozent(ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, Optional ByVal p_Wert As Double = 0) As Double
+            Dim pdc As Double = 0
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungen(i) Is Nothing OrElse m_listVerschaltungen(i).Wechselrichter Is Nothing Then Continue For
+                pdc += getWieOft(i) * CDbl(m_listVerschaltungen(i).Wechselrichter.PdcNenn_W)
+            Next
+            If pdc <= 0 Then Return 0
+            Return getGesamtPVLeistung_W(False) / pdc * 100.0
+        End Function
+
         ''' <summary>Summe der maximalen AC-Leistungen der Wechselrichter in W.</summary>
         Public Function getGesamtACMaxLeistung_W(ByVal p_gruppiert As Boolean) As Double
             Dim summe As Double = 0
