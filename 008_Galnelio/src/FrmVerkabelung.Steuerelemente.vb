@@ -14,4 +14,12 @@ Partial Class FrmVerkabelung
         End Get
     End Property
 
+    ' Die Namensteile der eingebetteten Steuerelemente je Kabelstrecke (Länge, Typ, Querschnitt) und
+    ' der Trenner vor der Zeilennummer; jeder Schlüssel hält seinen eigenen Namen.
+    Private Const STR_SEPARATOR As String = "STR_SEPARATOR"
+    Private Const STR_TEXTBOX_KABELLAENGE As String = "STR_TEXTBOX_KABELLAENGE"
+    Private Const STR_COMBO_KABELLAENGE As String = "STR_COMBO_KABELLAENGE"
+    Private Const STR_COMBO_KABELTYP As String = "STR_COMBO_KABELTYP"
+    Private Const STR_COMBO_KABELQUERSCHNITT As String = "STR_COMBO_KABELQUERSCHNITT"
+
 End Class
