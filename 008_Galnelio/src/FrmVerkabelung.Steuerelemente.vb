@@ -22,4 +22,18 @@ Partial Class FrmVerkabelung
     Private Const STR_COMBO_KABELTYP As String = "STR_COMBO_KABELTYP"
     Private Const STR_COMBO_KABELQUERSCHNITT As String = "STR_COMBO_KABELQUERSCHNITT"
 
+    ' Teil 5 fragt die Namen der Nachbar-Steuerelemente einer Längenauswahl und die Auswahl eines
+    ' Kabeltyps unter diesen Namen; Teil 4 hat sie als replaceComboBoxName… und setComboSelectedIndex.
+    Private Function getEmCtrlNameKabeltyp(ByVal p_comboKabellaenge As ComboBox) As Object
+        Return replaceComboBoxNameKabelLaengeToKabeltyp(p_comboKabellaenge)
+    End Function
+
+    Private Function getEmCtrlNameKabelquerschnitt(ByVal p_comboKabellaenge As ComboBox) As Object
+        Return replaceComboBoxNameKabelLaengeToKabelquerschnitt(p_comboKabellaenge)
+    End Function
+
+    Private Sub selectKabeltyp(ByVal p_comboKabeltyp As ComboBox)
+        setComboSelectedIndex(p_comboKabeltyp)
+    End Sub
+
 End Class

@@ -54,9 +54,19 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return Kabel.Nennquerschnitt_mm2
         End Function
 
+        ''' <summary>Das Dach (DachID), auf dem die Strecke liegt; die Standardverkabelung setzt es je Anschlussklemme.</summary>
+        Public Property DachID As Integer
+
+        ''' <summary>Die Nummer der Strecke, unter der die Verkabelungsmaske ihre Zeile der Strecke zuordnet.</summary>
+        Public Property Nummer As Integer
+
+        Public Function getKabel() As IKabel
+            Return Kabel
+        End Function
+
         ''' <summary>Eine Kopie der Strecke (dasselbe Kabel, dieselben Werte).</summary>
         Public Function copy() As Strecke
-            Return New Strecke(Kabel, EinfacheLaenge_m, Stecker, StreckenTyp, Anschluss, Anzahl)
+            Return New Strecke(Kabel, EinfacheLaenge_m, Stecker, StreckenTyp, Anschluss, Anzahl) With {.DachID = DachID, .Nummer = Nummer}
         End Function
 
     End Class
