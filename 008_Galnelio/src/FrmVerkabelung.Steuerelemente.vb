@@ -15,11 +15,12 @@ Partial Class FrmVerkabelung
     End Property
 
     ' Die Namensteile der eingebetteten Steuerelemente je Kabelstrecke (Länge, Typ, Querschnitt) und
-    ' der Trenner vor der Zeilennummer; jeder Schlüssel hält seinen eigenen Namen.
+    ' der Trenner vor der Zeilennummer: Länge und Typ heißen wie die Namen in FrmVerkabelung.vb
+    ' (c_ControlName…); Querschnitt und Trenner haben dort keinen und halten ihren eigenen Namen.
     Private Const STR_SEPARATOR As String = "STR_SEPARATOR"
-    Private Const STR_TEXTBOX_KABELLAENGE As String = "STR_TEXTBOX_KABELLAENGE"
-    Private Const STR_COMBO_KABELLAENGE As String = "STR_COMBO_KABELLAENGE"
-    Private Const STR_COMBO_KABELTYP As String = "STR_COMBO_KABELTYP"
+    Private Const STR_TEXTBOX_KABELLAENGE As String = c_ControlNameKabelLaenge
+    Private Const STR_COMBO_KABELLAENGE As String = c_ControlNameComboKabellaenge
+    Private Const STR_COMBO_KABELTYP As String = c_ControlNameComboKabeltyp
     Private Const STR_COMBO_KABELQUERSCHNITT As String = "STR_COMBO_KABELQUERSCHNITT"
 
     ' Teil 5 fragt die Namen der Nachbar-Steuerelemente einer Längenauswahl und die Auswahl eines
@@ -35,5 +36,25 @@ Partial Class FrmVerkabelung
     Private Sub selectKabeltyp(ByVal p_comboKabeltyp As ComboBox)
         setComboSelectedIndex(p_comboKabeltyp)
     End Sub
+
+    ' Teil 5 nennt die Vorgaben für alle Strecken (Länge als Text bei Meterware, Länge zur Auswahl,
+    ' Querschnitt) txtKabellaenge, comboKabellaenge und comboKabelQuerschnitt.
+    Private ReadOnly Property txtKabellaenge As Galnelio.Controls.TextBoxMaskedLanguage
+        Get
+            Return tbKabellaengeStandard
+        End Get
+    End Property
+
+    Private ReadOnly Property comboKabellaenge As Galnelio.Controls.ComboBox
+        Get
+            Return comboKabelLaengeStandard
+        End Get
+    End Property
+
+    Private ReadOnly Property comboKabelQuerschnitt As Galnelio.Controls.ComboBox
+        Get
+            Return comboQuerschnittStandard
+        End Get
+    End Property
 
 End Class
