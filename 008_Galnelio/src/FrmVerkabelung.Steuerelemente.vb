@@ -57,4 +57,10 @@ Partial Class FrmVerkabelung
         End Get
     End Property
 
+    ''' <summary>Die einfache Länge der Strecke in m.</summary>
+    Private Function getKabelLaenge_m(ByVal p_Strecke As Galnelio.Interface.Elektrik.IStrecke) As Decimal
+        If p_Strecke Is Nothing Then Return 0D
+        Return CDec(p_Strecke.EinfacheLaenge_m)
+    End Function
+
 End Class
