@@ -132,4 +132,28 @@ Public Class KombinationDataTest
         Assert.Equal(68, kombi.getAnzahlPVModule(True))
     End Sub
 
+    ''' <summary>
+    ''' Das Leistungsverhältnis der Kombination ist die PV-Leistung (STC) durch die DC-Nennleistung der
+    ''' Wechselrichter, jede Verschaltung so oft, wie sie verbaut wird:
+    ''' A: 2 Stränge zu 10 Modulen à 400 W = 8000 W an 5000 W, zweimal; B: 8 Module = 3200 W an 3000 W.
+    ''' (2 * 8000 + 3200) / (2 * 5000 + 3000) * 100 = 19200 / 13000 * 100 = 147,69 %.
+    ''' Ohne DC-Nennleistung gibt es kein Verhältnis (0).
+    ''' </summary>
+    <Fact>
+    Public Sub LeistungsverhaeltnisIstPVLeistungDurchDCNennleistung()
+        Dim wrA As Global.PVscout.Artikel.Wechselrichter = wr("WR-A", 5000D, 3)
+        wrA.PdcNenn_W = 5000D
+        Dim wrB As Global.PVscout.Artikel.Wechselrichter = wr("WR-B", 3000D, 1)
+        wrB.PdcNenn_W = 3000D
+        Dim kombi As New Kombination.Data()
+        kombi.addVerschaltung(verschaltung(wrA, 2, 10), 2)
+        kombi.addVerschaltung(verschaltung(wrB, 1, 8), 1)
+
+        Assert.Equal(19200.0 / 13000.0 * 100.0, kombi.getLeistungsverhaeltnis_prozent(False, True, -1), 6)
+
+        Dim ohneDC As New Kombination.Data()
+        ohneDC.addVerschaltung(verschaltung(wr("WR-C", 3000D, 1), 1, 8), 1)
+        Assert.Equal(0.0, ohneDC.getLeistungsverhaeltnis_prozent(False, True, -1))
+    End Sub
+
 End Class

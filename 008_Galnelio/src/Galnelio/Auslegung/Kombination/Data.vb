@@ -221,7 +221,7 @@ Namespace Galnelio.Auslegung.Kombination
                 pdc += getWieOft(i) * CDbl(m_listVerschaltungen(i).Wechselrichter.PdcNenn_W)
             Next
             If pdc <= 0 Then Return 0
-            Return getGesamtPVLeistung_W(False) / pdc * 100.0
+            Return getGesamtPVLeistung_W(True) / pdc * 100.0
         End Function
 
         ''' <summary>Summe der maximalen AC-Leistungen der Wechselrichter in W.</summary>
