@@ -81,9 +81,9 @@ Namespace GUI.ACAnschlussplan
 
                     For Each tempUnterverteilung As Galnelio.ACAnschlussPlan.ItemUnterverteilung In p_Anschlussplan.m_arrACAnschlussplanUnterverteilungItem
 
-                        ' Nummer is zero-based for display, so Nummer 0 shows as "Unterverteilung
+                        ' The ID is zero-based for display, so ID 0 shows as "Unterverteilung
                         ' 1".
-                        Dim templistitem As New System.Windows.Forms.ListViewItem(Replace(Galnelio.Sprache.Sprache.getText("Unterverteilung %1"), "%1", (tempUnterverteilung.Nummer + 1).ToString()))
+                        Dim templistitem As New System.Windows.Forms.ListViewItem(Replace(Galnelio.Sprache.Sprache.getText("Unterverteilung %1"), "%1", (tempUnterverteilung.ID + 1).ToString()))
 
                         'Länge
                         templistitem.SubItems.Add(tempUnterverteilung.Kabellaenge.ToString("0.00"))
@@ -93,7 +93,7 @@ Namespace GUI.ACAnschlussplan
                         tempTextbox.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
                         ' The control is found again by this name, so Nummer must be unique among
                         ' the sub-distributions.
-                        tempTextbox.Name = "tbKabellaengeAbUV_" & tempUnterverteilung.Nummer.ToString()
+                        tempTextbox.Name = "tbKabellaengeAbUV_" & tempUnterverteilung.ID.ToString()
                         AddHandler tempTextbox.TextChanged, AddressOf tbKabellaengeAbUV_TextChanged
                         tempTextbox.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
 
@@ -112,7 +112,7 @@ Namespace GUI.ACAnschlussplan
                         templistitem.SubItems.Add(tempUnterverteilung.Kabelquerschnitt.ToString("0.00"))
 
                         Dim tempCombobox As New Galnelio.Controls.ComboBox
-                        tempCombobox.Name = "cbKabelquerschnittAbUV_" & tempUnterverteilung.Nummer.ToString()
+                        tempCombobox.Name = "cbKabelquerschnittAbUV_" & tempUnterverteilung.ID.ToString()
                         tempCombobox.DropDownStyle = ComboBoxStyle.DropDownList
 
                         ' Every step is formatted as "0.00", the same way Kabelquerschnitt is
@@ -143,7 +143,7 @@ Namespace GUI.ACAnschlussplan
                         If DirectCast(.getControlFromName(tempCombobox.Name).Control, Galnelio.Controls.ComboBox).SelectedIndex = -1 Then
                             tempEPDComboWithRef = .getControlFromName(tempCombobox.Name)
                             For i = 0 To DirectCast(tempEPDComboWithRef.Control, Galnelio.Controls.ComboBox).Items.Count - 1
-                                If DirectCast(.getControlFromName(tempCombobox.Name).Control, Galnelio.Controls.ComboBox).Items(i).ToString() = p_Anschlussplan.getMinimalerQueschnittAC_AbUV_qmm(tempUnterverteilung.Nummer, 6).ToString("0.00") Then
+                                If DirectCast(.getControlFromName(tempCombobox.Name).Control, Galnelio.Controls.ComboBox).Items(i).ToString() = p_Anschlussplan.getMinimalerQueschnittAC_AbUV_qmm(tempUnterverteilung.ID, 6).ToString("0.00") Then
                                     DirectCast(.getControlFromName(tempCombobox.Name).Control, Galnelio.Controls.ComboBox).SelectedIndex = i
                                     Exit For
                                 End If
