@@ -262,5 +262,32 @@ Partial Public Class UserACAnschlussplan
     End Sub
 #End Region
 
+#Region "Meldungen"
+    ' Die Teile der Seite melden Grenzüberschreitungen (Spannungsabfall, NA-Schutz) im Statusmonitor
+    ' des Programms, unter zwei Namenspaaren: setErrorText/removeErrorText und MsgAdd/MsgDelete.
+    Private Sub setErrorText(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
+    End Sub
+
+    Private Sub removeErrorText(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_Objekt)
+    End Sub
+
+    Private Sub MsgAdd(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        setErrorText(p_Objekt)
+    End Sub
+
+    Private Sub MsgDelete(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        removeErrorText(p_Objekt)
+    End Sub
+#End Region
+
+    ''' <summary>Die Planungsvariante, deren AC-Anschlussplan die Seite zeigt: das Projekt.</summary>
+    Private ReadOnly Property m_objPlanungsvariante As Projekt
+        Get
+            Return g_projekt
+        End Get
+    End Property
+
 End Class
 End Namespace
