@@ -72,6 +72,31 @@ Namespace Galnelio.Auslegung.Kombination
             Next
         End Sub
 
+        ''' <summary>Das Leistungsverhältnis in Prozent unter dem Namen der Alternativenliste.</summary>
+        Public Function getLeistungsverhaeltnis(ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, Optional ByVal p_Wert As Object = Nothing) As Double
+            Return getLeistungsverhaeltnis_prozent(p_Schalter1, p_Schalter2)
+        End Function
+
+        ''' <summary>Die PV-Leistung (STC) der Kombination in W.</summary>
+        Public Function getGesamtleistung(ByVal p_gruppiert As Boolean) As Double
+            Return getGesamtPVLeistung_W(p_gruppiert)
+        End Function
+
+        ''' <summary>
+        ''' Der Jahresertrag der Kombination in kWh mal p_Faktor (der Abschlag, mit dem die Auslegung
+        ''' einen geminderten Ertrag zeigt; 1 ohne Abschlag). Die Schalter ändern die Summe nicht.
+        ''' </summary>
+        Public Function getJahresertrag_kWh(ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, ByVal p_Faktor As Double) As Double
+            Return getGesamtErtrag_kWh(True) * p_Faktor
+        End Function
+
+        ''' <summary>True, wenn die Kombination mit einem PV-Speicher gerechnet ist.</summary>
+        Public ReadOnly Property IstAkkuIntegriert As Boolean
+            Get
+                Return hatPvSpeicher()
+            End Get
+        End Property
+
     End Class
 
 End Namespace

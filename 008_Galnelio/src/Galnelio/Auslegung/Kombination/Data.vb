@@ -261,17 +261,17 @@ Namespace Galnelio.Auslegung.Kombination
         End Property
 
         ''' <summary>
-        ''' Die Nennleistung ein- und zweiphasiger Wechselrichter kommt je Phase, die der Wechselrichter
-        ''' belegt, auf die am wenigsten belastete Phase; dreiphasige belasten alle Phasen gleich.
-        ''' Eingehalten, wenn die Differenz zwischen stärkster und schwächster Phase die Grenze nicht
-        ''' übersteigt.
+        ''' Die Phasenschieflast in VA: die Nennleistung ein- und zweiphasiger Wechselrichter kommt je
+        ''' Phase, die der Wechselrichter belegt, auf die am wenigsten belastete Phase; dreiphasige
+        ''' belasten alle Phasen gleich. Die Schieflast ist die Differenz zwischen stärkster und
+        ''' schwächster Phase.
         ''' </summary>
-        Public Function PhasenschieflastEingehalten(ByVal p_GrenzeSchieflast_W As Double) As Boolean
+        Public Function getPhasenschieflast(ByVal p_gruppiert As Boolean) As Double
             Dim phasen As Double() = {0, 0, 0}
             For i As Integer = 0 To m_listVerschaltungen.Count - 1
                 Dim wr As Global.PVscout.Artikel.Wechselrichter = If(m_listVerschaltungen(i) Is Nothing, Nothing, m_listVerschaltungen(i).Wechselrichter)
                 If wr Is Nothing OrElse wr.AnzahlEinspeisephasen >= 3 OrElse wr.AnzahlEinspeisephasen < 1 Then Continue For
-                For n As Integer = 1 To getWieOft(i)
+                For n As Integer = 1 To getGewicht(i, p_gruppiert)
                     For p As Integer = 1 To wr.AnzahlEinspeisephasen
                         Dim kleinste As Integer = 0
                         For k As Integer = 1 To 2
@@ -281,7 +281,12 @@ Namespace Galnelio.Auslegung.Kombination
                     Next
                 Next
             Next
-            Return phasen.Max() - phasen.Min() <= p_GrenzeSchieflast_W
+            Return phasen.Max() - phasen.Min()
+        End Function
+
+        ''' <summary>Eingehalten, wenn die Phasenschieflast (jede Verschaltung so oft, wie sie verbaut wird) die Grenze nicht übersteigt.</summary>
+        Public Function PhasenschieflastEingehalten(ByVal p_GrenzeSchieflast_W As Double) As Boolean
+            Return getPhasenschieflast(True) <= p_GrenzeSchieflast_W
         End Function
 #End Region
 
