@@ -538,6 +538,39 @@ Namespace Galnelio.Artikel
         Public Property EingangskonfigurationNote As String = String.Empty
         Public Property WichtigNote As String = String.Empty
 
+        ''' <summary>Deutsche und englische Bezeichnung (bez.de ist die Bezeichnung, bez.en BezeichnungEN).</summary>
+        Public ReadOnly Property bez As Bezeichnungstexte
+            Get
+                Return New Bezeichnungstexte(Me)
+            End Get
+        End Property
+
+        Public Class Bezeichnungstexte
+            Private ReadOnly m_Wechselrichter As Wechselrichter
+
+            Public Sub New(ByVal p_Wechselrichter As Wechselrichter)
+                m_Wechselrichter = p_Wechselrichter
+            End Sub
+
+            Public Property de As String
+                Get
+                    Return m_Wechselrichter.Bezeichnung
+                End Get
+                Set(value As String)
+                    m_Wechselrichter.Bezeichnung = value
+                End Set
+            End Property
+
+            Public Property en As String
+                Get
+                    Return m_Wechselrichter.BezeichnungEN
+                End Get
+                Set(value As String)
+                    m_Wechselrichter.BezeichnungEN = value
+                End Set
+            End Property
+        End Class
+
         ''' <summary>Kleinster und größter Wert eines Bereichs (Frequenzbereich in Hz).</summary>
         Public Class Bereich
             Public Property Min As Decimal
