@@ -3,6 +3,7 @@ Namespace GUI.Auslegung
 
         Public Sub New()
             MyBase.New()
+            InitializeComponent()
         End Sub
 
         ''' <summary>
@@ -19,11 +20,6 @@ Namespace GUI.Auslegung
         Public Sub SimpleInit()
             init()
         End Sub
-
-        ''' <summary>Der Filter gilt für das ganze Projekt, nicht je Dach.</summary>
-        Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
-            Return False
-        End Function
 
     End Class
 End Namespace

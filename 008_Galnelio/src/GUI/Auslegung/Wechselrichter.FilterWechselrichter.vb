@@ -30,7 +30,7 @@ Namespace GUI.Auslegung
         ''' <summary>
         ''' Always False, so no entry for several roofs is offered.
         ''' </summary>
-        Public Overloads Function showMenuItemMehrereDaecher() As Boolean
+        Public Overloads Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
             Return False
         End Function
 
