@@ -118,7 +118,7 @@ Partial Public Class UserFilterWechselrichter
         If comboFilterWaehlen.SelectedIndex <> -1 Then
             ' The saved filter is looked up by its displayed text, so combo entries must match the
             ' keys in m_GespeicherteFilter.
-            m_AktuellGewaehlterFilter = CType(m_GespeicherteFilter.Item(comboFilterWaehlen.SelectedItem.ToString), FilterWechselrichter)
+            m_AktuellGewaehlterFilter = CType(m_GespeicherteFilter.getFilter(comboFilterWaehlen.SelectedItem.ToString), FilterWechselrichter)
         Else
             Return
         End If
@@ -227,7 +227,7 @@ Partial Public Class UserFilterWechselrichter
         If comboFilterWaehlen.SelectedIndex = -1 Then
             Return
         End If
-        m_AktuellGewaehlterFilter = CType(m_GespeicherteFilter.Item(comboFilterWaehlen.SelectedItem.ToString), FilterWechselrichter)
+        m_AktuellGewaehlterFilter = CType(m_GespeicherteFilter.getFilter(comboFilterWaehlen.SelectedItem.ToString), FilterWechselrichter)
 
         ' Re-enabling the combo reapplies the selected filter only in the full version or while
         ' saved filters are in use.

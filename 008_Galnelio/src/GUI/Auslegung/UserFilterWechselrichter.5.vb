@@ -64,7 +64,7 @@ Namespace GUI.Auslegung
                             ' never points at a removed entry.
                             Me.cmb_Filter.SelectedIndex = 0
                         End If
-                        m_GespeicherteFilter.Remove(strFilter)
+                        m_GespeicherteFilter.loescheFilter(strFilter)
                     End If
                 End If
             End If

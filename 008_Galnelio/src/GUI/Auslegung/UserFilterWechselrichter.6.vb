@@ -17,7 +17,7 @@ Partial Public Class UserFilterWechselrichter
     Public Function getFilterWechselrichterVonGUI() As FilterWechselrichter
         ' gespeicherter Filter
         If Me.rbChooseBetterTarifGewaehltbarJA.Checked AndAlso Me.cobWechselrichterTarif.SelectedItem IsNot Nothing Then
-            Dim gespeicherterFilter As FilterWechselrichter = Me.m_GespeicherteFilter.Item(Me.cobWechselrichterTarif.SelectedItem.ToString())
+            Dim gespeicherterFilter As FilterWechselrichter = Me.m_GespeicherteFilter.getFilter(Me.cobWechselrichterTarif.SelectedItem.ToString())
             If gespeicherterFilter IsNot Nothing Then
                 Return gespeicherterFilter
             End If

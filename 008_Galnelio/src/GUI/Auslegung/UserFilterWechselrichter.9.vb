@@ -135,7 +135,7 @@ Partial Public Class UserFilterWechselrichter
                 r = ausl.tbFilterName.Text
             End If
 
-            m_GespeicherteFilter.addRastername(r, Me.getFilterEinstellungen())
+            m_GespeicherteFilter.setFilter(r, Me.getFilterEinstellungen())
 
             ' The checkbox records whether the filter overwrote an existing name or was saved
             ' under a new one.

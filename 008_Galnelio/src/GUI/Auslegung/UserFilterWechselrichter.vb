@@ -55,7 +55,7 @@ Partial Public Class UserFilterWechselrichter
         If m_GespeicherteFilter Is Nothing OrElse filterWechselrichter Is Nothing Then
             setFilterAuswahl(String.Empty, False)
         Else
-            Dim selectedFilterModel As String = m_GespeicherteFilter.getFilterName(filterWechselrichter)
+            Dim selectedFilterModel As String = m_GespeicherteFilter.getName(filterWechselrichter)
             If String.IsNullOrEmpty(selectedFilterModel) Then
                 setFilterAuswahl(String.Empty, False)
             Else
