@@ -201,12 +201,12 @@ Partial Public Class FrmWechselrichter
 
         'Freigabe()
 
-        Me.m_Freigabe = CType(fm.PopupSettings, Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe)
+        Me.m_Freigabe = CType(fm.Freigabe, Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe)
 
         ' The form-level release is always updated, and the inverter only when one is being
         ' edited.
         If Me.m_aktuelzuEditierendesWR IsNot Nothing Then
-            Me.m_aktuelzuEditierendesWR.Laenderfreigabe = fm.PopupSettings
+            Me.m_aktuelzuEditierendesWR.Laenderfreigabe = fm.Freigabe
         End If
 
     End Sub

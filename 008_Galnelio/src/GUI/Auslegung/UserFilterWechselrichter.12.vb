@@ -81,11 +81,11 @@ Partial Public Class UserFilterWechselrichter
     Private Sub comboTechnologie_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
         ' The same status object is passed to both addStatus and removeStatus. It is shown in the
         ' NOTOK colour with Show.ALWAYS.
-        Dim status As New Controls.StatusMonitor.Objekt(Controls.StatusMonitor.Message.TRAFOLOS_PRUEFEN, Controls.StatusMonitor.Farbe.NOTOK, Controls.StatusMonitor.Show.ALWAYS)
+        Dim status As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.TRAFOLOS_PRUEFEN, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
         ' The loop stops at the first thin-film roof paired with a TRAFOLOS or UNBEKANNT
         ' technology, so once the warning is added, no later roof can remove it. With no roofs the
         ' body never runs, and any warning already shown stays as it is.
-        For i As Integer = 0 To ModPVscout.getDachInfoListe.Length - 1
+        For i As Integer = 0 To ModPVscout.getDachInfoListe.Count - 1
             ' UNBEKANNT triggers the same warning as TRAFOLOS. The combo value is read again on
             ' every iteration, but it cannot change during the loop.
             If (Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.TRAFOLOS OrElse Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe(i).Modul.Zellentyp = Typ.Zellen.DUENNFILM Then

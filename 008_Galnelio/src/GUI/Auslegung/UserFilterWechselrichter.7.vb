@@ -406,7 +406,7 @@ Namespace GUI.Auslegung
                     m_CosPhiAktiv.Checked = p_FilterWechselrichter.CosPhiAktiv
                 Else
                     'Standardwert nach Anlagenleistung
-                    anlagenleistung = ModPVscout.g_projekt.Anlagenleistung
+                    anlagenleistung = ModPVscout.g_projekt.Anlagenleistung_kWp
 
                     ' Default steps by Anlagenleistung: 3.9 gives 1, 4 and 14.9 give 0.95, 15 and
                     ' above give 0.9.

@@ -129,17 +129,17 @@ Partial Public Class UserFilterWechselrichter
             End If
 
             r = String.Empty
-            If ausl.rbVorhandenerFilter.Checked Then
-                r = CStr(ausl.cbFilterName.SelectedItem)
+            If ausl.radioVorhandenerFilter.Checked Then
+                r = CStr(ausl.cmbFilterWaehlen.SelectedItem)
             Else
-                r = ausl.tbFilterName.Text
+                r = ausl.txtNeuerFilterName.Text
             End If
 
             m_GespeicherteFilter.setFilter(r, Me.getFilterEinstellungen())
 
             ' The checkbox records whether the filter overwrote an existing name or was saved
             ' under a new one.
-            If ausl.rbVorhandenerFilter.Checked Then
+            If ausl.radioVorhandenerFilter.Checked Then
                 cbFilterVorhanden.Checked = True
             Else
                 cbFilterVorhanden.Checked = False
