@@ -14,6 +14,11 @@ Partial Public Class FrmWechselrichter
         fillListViewImportExport()
     End Sub
 
+    ''' <summary>Die Listen nach einem Import oder Speichern neu füllen.</summary>
+    Private Sub aktuzuliste()
+        fillListViews()
+    End Sub
+
     Private Sub fuelleListen()
         fillListViews()
     End Sub
@@ -51,6 +56,10 @@ Partial Public Class FrmWechselrichter
         If p_WR Is Nothing Then p_WR = m_defaultWechselrichter
         schreibeWerte(p_WR)
     End Sub
+
+    ' Die Zeilenumbruchzeichen, die aus einer Bezeichnung entfernt werden (ASCII 13 und 10).
+    Private ReadOnly ascii13 As String = Chr(13)
+    Private ReadOnly ascii10 As String = Chr(10)
 
 #Region "Wirkungsgradkurven"
 
