@@ -571,6 +571,36 @@ Namespace Galnelio.Artikel
             End Property
         End Class
 
+        ''' <summary>Eigenschaften, nach denen die Verschaltung Stringzahlen auswählt.</summary>
+        Public Property Eigenschaften As New WechselrichterEigenschaften
+
+        Public Class WechselrichterEigenschaften
+            ''' <summary>Nur eine gerade Zahl von Strings ist zulässig (2, 4, 6 ...).</summary>
+            Public Property GeradeStringanzahl As Boolean
+        End Class
+
+        ''' <summary>Einstellungen des Wechselrichters, wie die Verschaltung sie liest.</summary>
+        Public ReadOnly Property Einstellungen As WechselrichterEinstellungen
+            Get
+                Return New WechselrichterEinstellungen(Me)
+            End Get
+        End Property
+
+        Public Class WechselrichterEinstellungen
+            Private ReadOnly m_Wechselrichter As Wechselrichter
+
+            Public Sub New(ByVal p_Wechselrichter As Wechselrichter)
+                m_Wechselrichter = p_Wechselrichter
+            End Sub
+
+            ''' <summary>Jeder Strang darf einen eigenen Eingang bekommen (Einzelstranganschluss).</summary>
+            Public ReadOnly Property EinzelanschlussMoeglich As Boolean
+                Get
+                    Return m_Wechselrichter.Einzelstranganschluss
+                End Get
+            End Property
+        End Class
+
         ''' <summary>Kleinster und größter Wert eines Bereichs (Frequenzbereich in Hz).</summary>
         Public Class Bereich
             Public Property Min As Decimal
