@@ -27,23 +27,23 @@ Partial Public Class UserFilterWechselrichter
         ' translated text switches it off, and the same rule applies to battery, wallbox and
         ' storage.
         Dim dreiphasen As Boolean = True
-        If Me.cobDreiphasen.SelectedItem IsNot Nothing AndAlso Me.cobDreiphasen.SelectedItem.ToString() = Uebersetzung.getText("") Then
+        If Me.cobDreiphasen.SelectedItem IsNot Nothing AndAlso Me.cobDreiphasen.SelectedItem.ToString() = Galnelio.Sprache.Uebersetzung.getText("") Then
             dreiphasen = False
         End If
 
         ' Batterie und WallBox
         Dim batterie As Boolean = True
-        If Me.cobBatterie.SelectedItem IsNot Nothing AndAlso Me.cobBatterie.SelectedItem.ToString() = Uebersetzung.getText("") Then
+        If Me.cobBatterie.SelectedItem IsNot Nothing AndAlso Me.cobBatterie.SelectedItem.ToString() = Galnelio.Sprache.Uebersetzung.getText("") Then
             batterie = False
         End If
 
         Dim wallbox As Boolean = True
-        If Me.cobWallbox.SelectedItem IsNot Nothing AndAlso Me.cobWallbox.SelectedItem.ToString() = Uebersetzung.getText("") Then
+        If Me.cobWallbox.SelectedItem IsNot Nothing AndAlso Me.cobWallbox.SelectedItem.ToString() = Galnelio.Sprache.Uebersetzung.getText("") Then
             wallbox = False
         End If
 
         Dim speicher As Boolean = True
-        If Me.cobSpeicher.SelectedItem IsNot Nothing AndAlso Me.cobSpeicher.SelectedItem.ToString() = Uebersetzung.getText("") Then
+        If Me.cobSpeicher.SelectedItem IsNot Nothing AndAlso Me.cobSpeicher.SelectedItem.ToString() = Galnelio.Sprache.Uebersetzung.getText("") Then
             speicher = False
         End If
 
@@ -167,7 +167,7 @@ Partial Public Class UserFilterWechselrichter
         ' stays NEIN. Without it, the selected item is cast directly.
         If NSRPruefungAktiv() Then
             If NSRAuswahlAktiv() Then
-                If Me.cobNSR.SelectedItem = Uebersetzung.getText("") Then
+                If Me.cobNSR.SelectedItem = Galnelio.Sprache.Uebersetzung.getText("") Then
                     nsr = EntscheidungErweitert.JA
                 End If
             End If

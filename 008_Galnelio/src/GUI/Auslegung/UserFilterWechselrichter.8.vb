@@ -146,7 +146,7 @@ Partial Public Class UserFilterWechselrichter
                 If Me.cboGespeicherteFilter.Items.Count > 0 Then
                     ' m_GespeicherteFilter must be set whenever cbGespeicherterFilter can be
                     ' checked, because the filter is looked up by the chosen name.
-                    Filter = m_GespeicherteFilter(get_Filter_name)
+                    Filter = m_GespeicherteFilter.getFilter(get_Filter_name)
                 End If
             End If
         Else

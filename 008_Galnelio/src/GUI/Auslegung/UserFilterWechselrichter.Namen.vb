@@ -56,6 +56,73 @@ Namespace GUI.Auslegung
             speichern_WechselrichterFilter(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>Die Liste der gespeicherten Filter füllen und den genannten wählen.</summary>
+        Private Sub setFilterAuswahl(ByVal p_GewaehlterFilterName As String, ByVal p_VorhandeneFilterAuswaehlen As Boolean)
+            initComboBoxWechselrichterFilter(p_GewaehlterFilterName, p_VorhandeneFilterAuswaehlen)
+        End Sub
+
+        ''' <summary>Der Standardfilter: ein neuer Filter mit seinen Richtwerten (wie ResetMe ihn nimmt).</summary>
+        Private Function getStandardFilter() As Galnelio.PVGenerator.FilterWechselrichter
+            Return New Galnelio.PVGenerator.FilterWechselrichter
+        End Function
+
+        ''' <summary>Alle Wechselrichter der Datenbank.</summary>
+        Private Function getWechselrichterListe() As List(Of PVscout.Artikel.Wechselrichter)
+            Return ModPVscout.getWechselrichterDatabase()
+        End Function
+
+        ''' <summary>Schreibt den Filter in die Steuerelemente und zeigt die Wechselrichterliste.</summary>
+        Private Sub ladeFilter(ByVal p_Filter As Galnelio.PVGenerator.FilterWechselrichter, ByVal p_Liste As List(Of PVscout.Artikel.Wechselrichter))
+            schreibeFilterWechselrichterAufGUI(p_Filter)
+            If p_Liste IsNot Nothing Then setWechselrichterListe(p_Liste.ToArray())
+        End Sub
+
+        ' Die Grenzen der DC-Nennleistung, die der Filter zeigt.
+        Private Function getMinDCLeistung() As Decimal
+            Return m_minValueDCNennleistung
+        End Function
+
+        Private Function getMaxDCLeistung() As Decimal
+            Return m_maxValueDCNennleistung
+        End Function
+
+        ' Eine Zeile der Wechselrichterliste ist gewählt, wenn ihr Kästchen gesetzt ist.
+        Private Function isLVDetailsSelektiert(ByVal p_Zeile As System.Windows.Forms.ListViewItem) As Boolean
+            Return p_Zeile IsNot Nothing AndAlso p_Zeile.Checked
+        End Function
+
+        Private Sub setLVDetailsSelektiert(ByVal p_Zeile As System.Windows.Forms.ListViewItem, ByVal p_Selektiert As Boolean)
+            If p_Zeile IsNot Nothing Then p_Zeile.Checked = p_Selektiert
+        End Sub
+
+        ' Meldungen im Statusmonitor zeigen bzw. entfernen.
+        Private Sub setMsg(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(p_Sender, p_Meldung)
+        End Sub
+
+        Private Sub unsetMsg(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Meldung)
+        End Sub
+
+        Private Sub Status(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+            setMsg(p_Sender, p_Meldung)
+        End Sub
+
+        Private Sub StatusHinzufuegen(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+            setMsg(Me, p_Meldung)
+        End Sub
+
+        Private Sub StatusEntfernen(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+            unsetMsg(Me, p_Meldung)
+        End Sub
+
+        ''' <summary>Die Liste der Wechselrichter (lvListe des Designers).</summary>
+        Private ReadOnly Property listWechselrichter As Galnelio.Controls.ListView
+            Get
+                Return lvListe
+            End Get
+        End Property
+
         ''' <summary>Die größte Abweichung vom MPP, die die Liste zeigt (Feld des Filters).</summary>
         Private ReadOnly Property AbweichungListviewMaxWert_MP As Decimal
             Get
