@@ -19,6 +19,25 @@ Partial Public Class FrmWechselrichter
         fillListViews()
     End Sub
 
+    ''' <summary>Die Listen nach dem Speichern neu füllen.</summary>
+    Private Sub listeMitBenutzerWrAktualisieren()
+        fillListViews()
+    End Sub
+
+    ''' <summary>Einen Wechselrichter in die Benutzerdatenbank schreiben lassen (die Empfänger des Ereignisses speichern ihn).</summary>
+    Private Sub speicherArtikelBenutzerWR(ByVal p_WR As PVscout.Artikel.Wechselrichter)
+        RaiseEvent schreibeWRInBenutzerDatenbank(Me, p_WR)
+    End Sub
+
+    ' Meldungen im Statusmonitor zeigen bzw. entfernen.
+    Private Sub addMonitorObjekt(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Meldung)
+    End Sub
+
+    Private Sub removeMonitorObjekt(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_Meldung)
+    End Sub
+
     Private Sub fuelleListen()
         fillListViews()
     End Sub
