@@ -3,6 +3,13 @@ Partial Public Class FrmWechselrichter
     ' Die Teile der Maske rufen einige Methoden unter Namen, die keine Kopie hält: sie stehen hier und
     ' führen zu dem, was die Maske dafür hat.
 
+    ''' <summary>Die Übersichtsliste heißt in FrmWechselrichter.3 und PVscout/FrmWechselrichter ListView1 (lvListeOverview des Designers).</summary>
+    Private ReadOnly Property ListView1 As Galnelio.Controls.ListView
+        Get
+            Return lvListeOverview
+        End Get
+    End Property
+
     ''' <summary>Die Listen des Benutzers (Übersicht, Import/Export) anlegen bzw. füllen.</summary>
     Private Sub initListViewMe()
         initListViewOverview()

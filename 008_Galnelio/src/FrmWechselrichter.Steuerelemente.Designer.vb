@@ -6,7 +6,6 @@ Partial Public Class FrmWechselrichter
     Friend WithEvents Dc_Max_Eingang As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents Dc_Min_Eingang As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents Eta75 As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents ListView1 As Galnelio.Controls.ListView
     Friend WithEvents TextBoxDescValueUnitLanguage1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents TextBoxDescValueUnitLanguage10 As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents TextBoxDescValueUnitLanguage13 As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -423,8 +422,6 @@ Partial Public Class FrmWechselrichter
         Me.Dc_Min_Eingang.Name = "Dc_Min_Eingang"
         Me.Eta75 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.Eta75.Name = "Eta75"
-        Me.ListView1 = New Galnelio.Controls.ListView()
-        Me.ListView1.Name = "ListView1"
         Me.TextBoxDescValueUnitLanguage1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.TextBoxDescValueUnitLanguage1.Name = "TextBoxDescValueUnitLanguage1"
         Me.TextBoxDescValueUnitLanguage10 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -851,7 +848,7 @@ Partial Public Class FrmWechselrichter
             Me.tb_Eta20_3, Me.tb_Eta100_3, Me.tb_Eta50_3, Me.panWirkungsgradKurve1, Me.panMppTracker, Me.panEinzelneMPPTracker0, _
             Me.regMppTracker, Me.panEinzelneMPPTracker1, Me.tb_IdcMax1, Me.tb_AnzahlAnschlussklemmen1, Me.tb_PdcMaxJeEingang1, Me.panEinzelneMPPTracker2, _
             Me.tb_IdcMax2, Me.tb_AnzahlAnschlussklemmen2, Me.tb_PdcMaxJeEingang2, Me.tb_IdcMaxGesamt, Me.comboAktuell, Me.labAktuell, _
-            Me.upSuche, Me.buLaenderfreigabe, Me.Dc_Max_Eingang, Me.Dc_Min_Eingang, Me.Eta75, Me.ListView1, _
+            Me.upSuche, Me.buLaenderfreigabe, Me.Dc_Max_Eingang, Me.Dc_Min_Eingang, Me.Eta75, _
             Me.TextBoxDescValueUnitLanguage1, Me.TextBoxDescValueUnitLanguage10, Me.TextBoxDescValueUnitLanguage13, Me.TextBoxDescValueUnitLanguage14, Me.TextBoxDescValueUnitLanguage2, Me.TextBoxDescValueUnitLanguage3, _
             Me.TextBoxDescValueUnitLanguage36, Me.TextBoxDescValueUnitLanguage4, Me.TextBoxDescValueUnitLanguage5, Me.TextBoxDescValueUnitLanguage6, Me.TextBoxDescValueUnitLanguage7, Me.TextBoxDescValueUnitLanguage8, _
             Me.TextBoxDescValueUnitLanguage9, Me.TextBoxEigenverbrauch, Me.TextBoxMaxDCLeistungJeEingang, Me.buBearbeiten, Me.buBtnChkMe, Me.buBtnChkMelvaTo, _

@@ -161,7 +161,7 @@ Partial Public Class FrmWechselrichter
         ' txtPdcMaximalMPP was empty.
         WR.MPPTrackerMPPI = AnzahlMPPTracker
         WR.MPPTrackerMaxMPP = MPPiPacNennMax
-        WR.Technologie = cmbTechnologie.getValueAsEnum(Of Galnelio.Typ.WechselrichterTechnologie)()
+        WR.Technologie = cmbTechnologie.getENUMValue(Of Galnelio.Typ.WechselrichterTechnologie)()
         WR.Einheit = Galnelio.Typ.Unit.STUECK
         WR.Transformator = chkTransformator.Checked
         ' A zero or negative Euro efficiency falls back to the maximum efficiency. For example,
