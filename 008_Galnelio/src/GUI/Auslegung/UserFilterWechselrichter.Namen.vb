@@ -56,6 +56,44 @@ Namespace GUI.Auslegung
             speichern_WechselrichterFilter(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>Den gewählten gespeicherten Filter löschen (Knopf und Entf-Taste).</summary>
+        Private Sub OnClearFilters()
+            loescheFilter()
+        End Sub
+
+        ''' <summary>Die Liste der gespeicherten Filter neu laden und den genannten wählen.</summary>
+        Private Sub FilterlisteLaden(ByVal p_FilterName As String, ByVal p_VorhandeneFilterAuswaehlen As Boolean)
+            initComboBoxWechselrichterFilter(p_FilterName, p_VorhandeneFilterAuswaehlen)
+        End Sub
+
+        ''' <summary>Den Filter anwenden: die Liste nach ihm vorsortieren (wie der Knopf Vorsortieren).</summary>
+        Private Sub Suchen(ByVal p_Sender As Object, ByVal p_e As EventArgs)
+            buVorsotieren_Click(p_Sender, p_e)
+        End Sub
+
+        ''' <summary>Die Steuerelemente auf die Richtwerte eines neuen Filters zurücksetzen.</summary>
+        Private Sub Reset(ByVal p_Filter As Galnelio.PVGenerator.FilterWechselrichter)
+            ResetMe()
+        End Sub
+
+        ''' <summary>Filter und Wechselrichterliste neu anzeigen.</summary>
+        Private Sub ReloadItems(ByVal p_Filter As Galnelio.PVGenerator.FilterWechselrichter, ByVal p_Liste As List(Of PVscout.Artikel.Wechselrichter))
+            ladeFilter(p_Filter, p_Liste)
+        End Sub
+
+        Private Function getListe() As List(Of PVscout.Artikel.Wechselrichter)
+            Return getWechselrichterListe()
+        End Function
+
+        ''' <summary>
+        ''' Solange die Auslegung rechnet (p_Laeuft), sind die Auswahl der Hersteller und der
+        ''' Wechselrichter gesperrt.
+        ''' </summary>
+        Private Sub ButtonsAndControlsDerMarkenauswahlhilfeSetzen(ByVal p_Laeuft As Boolean)
+            lvHersteller.Enabled = Not p_Laeuft
+            lvListe.Enabled = Not p_Laeuft
+        End Sub
+
         ''' <summary>Die Liste der gespeicherten Filter füllen und den genannten wählen.</summary>
         Private Sub setFilterAuswahl(ByVal p_GewaehlterFilterName As String, ByVal p_VorhandeneFilterAuswaehlen As Boolean)
             initComboBoxWechselrichterFilter(p_GewaehlterFilterName, p_VorhandeneFilterAuswaehlen)
