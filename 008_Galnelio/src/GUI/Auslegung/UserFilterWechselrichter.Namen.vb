@@ -5,8 +5,8 @@ Namespace GUI.Auslegung
         ' Steuerelementen lesen (getFilterWechselrichterVonGUI), einen Filter in die Steuerelemente
         ' schreiben (schreibeFilterWechselrichterAufGUI), die Liste nach einem Filter vorsortieren
         ' (doFilterWechselrichterVorsotieren), alle bzw. keine Wechselrichter wählen (toogle), die
-        ' Wechselrichterliste anzeigen (schreibeWechselrichterListeAufGui), den gewählten Filter löschen
-        ' bzw. speichern (loescheFilter, speichern_WechselrichterFilter).
+        ' Wechselrichterliste anzeigen (schreibeWechselrichterListeAufGui), den gewählten Filter speichern
+        ' (speichern_WechselrichterFilter).
 
         Private Function getFilterEinstellungen() As Galnelio.PVGenerator.FilterWechselrichter
             Return getFilterWechselrichterVonGUI()
@@ -48,8 +48,21 @@ Namespace GUI.Auslegung
             schreibeWechselrichterListeAufGui(p_arrWechselrichter)
         End Sub
 
+        ''' <summary>Die Zeilen der Wechselrichterliste löschen, bevor schreibeListView sie neu füllt.</summary>
         Private Sub Loeschen()
-            loescheFilter()
+            ListView1.Items.Clear()
+        End Sub
+
+        ''' <summary>Die Zeilen, die schreibeListView in m_ListeWR gesammelt hat, in die Liste stellen und das Zeichnen wieder freigeben.</summary>
+        Private Sub zeigeWechselrichterListe()
+            ListView1.Items.Clear()
+            If m_ListeWR IsNot Nothing Then ListView1.Items.AddRange(m_ListeWR.ToArray())
+            ListView1.EndUpdate()
+        End Sub
+
+        ''' <summary>Die Liste neu laden (IReloadable.ReloadMe).</summary>
+        Private Sub reload()
+            ReloadMe()
         End Sub
 
         Private Sub speichereFilter()
