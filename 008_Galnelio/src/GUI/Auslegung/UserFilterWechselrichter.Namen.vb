@@ -94,6 +94,18 @@ Namespace GUI.Auslegung
             ladeFilter(p_Filter, p_Liste)
         End Sub
 
+        ''' <summary>Die Wechselrichter der Datenbank, nach dem Filter der Steuerelemente vorsortiert.</summary>
+        Private Function getGefilterteWechselrichter() As List(Of PVscout.Artikel.Wechselrichter)
+            Dim l_Filter As Galnelio.PVGenerator.FilterWechselrichter = getFilterWechselrichterVonGUI()
+            Dim l_Liste As List(Of PVscout.Artikel.Wechselrichter) = getWechselrichterListe()
+            If l_Filter Is Nothing OrElse l_Liste Is Nothing Then Return l_Liste
+            Return l_Filter.WechselrichterVorsortieren(l_Liste, get_Filter_name())
+        End Function
+
+        Private Sub fillListView(ByVal p_Liste As List(Of PVscout.Artikel.Wechselrichter))
+            If p_Liste IsNot Nothing Then schreibeListView(p_Liste.ToArray())
+        End Sub
+
         Private Function getListe() As List(Of PVscout.Artikel.Wechselrichter)
             Return getWechselrichterListe()
         End Function
