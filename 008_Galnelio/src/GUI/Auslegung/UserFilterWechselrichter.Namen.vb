@@ -179,6 +179,20 @@ Namespace GUI.Auslegung
             unsetMsg(Me, p_Meldung)
         End Sub
 
+        ' getFilterWechselrichterVonGUI nimmt den gespeicherten Filter, wenn das Kästchen "vorhandenen Filter
+        ' verwenden" gesetzt und einer gewählt ist: das Kästchen und die Auswahl des Designers.
+        Private ReadOnly Property rbChooseBetterTarifGewaehltbarJA As System.Windows.Forms.CheckBox
+            Get
+                Return cbVorhandenenFilterVerwenden
+            End Get
+        End Property
+
+        Private ReadOnly Property cobWechselrichterTarif As Galnelio.Controls.ComboBoxLanguage
+            Get
+                Return comboFilterWaehlen
+            End Get
+        End Property
+
         ''' <summary>Die Liste der Wechselrichter (lvListe des Designers).</summary>
         Private ReadOnly Property listWechselrichter As Galnelio.Controls.ListView
             Get

@@ -46,7 +46,6 @@ Partial Class UserFilterWechselrichter
     Friend WithEvents cobSolarEdgeOptimierer As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents cobSpeicher As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents cobWallbox As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents cobWechselrichterTarif As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents labAktuellerFilter As Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAkkuVerbindung As Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAngebotskWpSIST As Galnelio.Controls.LabelLanguage
@@ -91,7 +90,6 @@ Partial Class UserFilterWechselrichter
     Friend WithEvents pnlSonstige As Galnelio.Controls.Panel
     Friend WithEvents pnlSpeziell As Galnelio.Controls.Panel
     Friend WithEvents pnlWechselrichterAuswahl As Galnelio.Controls.Panel
-    Friend WithEvents rbChooseBetterTarifGewaehltbarJA As Galnelio.Controls.RadioButton.RadioButtonLanguage
     Friend WithEvents rbTransformatortypUndefiniert As Galnelio.Controls.RadioButton.RadioButtonLanguage
     Friend WithEvents tbUeberdimensionierung As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtAClVon As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -288,8 +286,6 @@ Partial Class UserFilterWechselrichter
         Me.cobSpeicher.Name = "cobSpeicher"
         Me.cobWallbox = New Galnelio.Controls.ComboBoxLanguage()
         Me.cobWallbox.Name = "cobWallbox"
-        Me.cobWechselrichterTarif = New Galnelio.Controls.ComboBoxLanguage()
-        Me.cobWechselrichterTarif.Name = "cobWechselrichterTarif"
         Me.labAktuellerFilter = New Galnelio.Controls.LabelLanguage()
         Me.labAktuellerFilter.Name = "labAktuellerFilter"
         Me.lblAkkuVerbindung = New Galnelio.Controls.LabelLanguage()
@@ -378,8 +374,6 @@ Partial Class UserFilterWechselrichter
         Me.pnlSpeziell.Name = "pnlSpeziell"
         Me.pnlWechselrichterAuswahl = New Galnelio.Controls.Panel()
         Me.pnlWechselrichterAuswahl.Name = "pnlWechselrichterAuswahl"
-        Me.rbChooseBetterTarifGewaehltbarJA = New Galnelio.Controls.RadioButton.RadioButtonLanguage()
-        Me.rbChooseBetterTarifGewaehltbarJA.Name = "rbChooseBetterTarifGewaehltbarJA"
         Me.rbTransformatortypUndefiniert = New Galnelio.Controls.RadioButton.RadioButtonLanguage()
         Me.rbTransformatortypUndefiniert.Name = "rbTransformatortypUndefiniert"
         Me.tbUeberdimensionierung = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -416,14 +410,14 @@ Partial Class UserFilterWechselrichter
             Me.cbWandlung, Me.cblaender, Me.cbnachLeistungFiltern, Me.cbxAnzahlMPPT, Me.cbxMPPTracker, Me.cbxNEA, _
             Me.cbxSollWR, Me.chkAkkukompatibel, Me.ckbxNurAusgewaehlte, Me.ckbxmitTransformator, Me.ckbxohneTransformator, Me.cobBatterie, _
             Me.cobDatenbank, Me.cobDreiphasen, Me.cobEinspeiseRegelung, Me.cobLognetzklasse, Me.cobNSR, Me.cobSolarEdgeOptimierer, _
-            Me.cobSpeicher, Me.cobWallbox, Me.cobWechselrichterTarif, Me.labAktuellerFilter, Me.lblAkkuVerbindung, Me.lblAngebotskWpSIST, _
+            Me.cobSpeicher, Me.cobWallbox, Me.labAktuellerFilter, Me.lblAkkuVerbindung, Me.lblAngebotskWpSIST, _
             Me.lblDimensionierungsfaktor, Me.lblDimensionierungsfaktorHinweis, Me.lblFilterAnpassen, Me.lblHinweisSpeicher, Me.lstCosPhietLokal, Me.m_AnzahlMPPT, _
             Me.m_AnzahlMPPTAktiv, Me.m_Demomodus, Me.m_Kaskadierung, Me.m_KaskadierungAktiv, Me.m_MehrereMPP, Me.m_MehrereMPPAktiv, _
             Me.m_Norm, Me.m_NormAktiv, Me.m_cboHerstellerAkku, Me.nudEinfuehrung, Me.panDCOptimizer, Me.panDatenbank, _
             Me.panFilterButtons, Me.panFilterWaehlen, Me.panFilterZeilen, Me.panHerstellerWr, Me.panIndoorOutdoor, Me.panListe, _
             Me.panTechnologie, Me.panWrMitAkku, Me.pnFilterWaehlen, Me.pnlAuslegungsgrenzenBearbeiten, Me.pnlAuswahl, Me.pnlBearbeitenKnoepfe, _
             Me.pnlDimensionierungsfaktor, Me.pnlFilter, Me.pnlFilterListe, Me.pnlFilterParameter, Me.pnlGrenzenBearbeiten, Me.pnlHersteller, _
-            Me.pnlKonzept, Me.pnlLeistung, Me.pnlSonstige, Me.pnlSpeziell, Me.pnlWechselrichterAuswahl, Me.rbChooseBetterTarifGewaehltbarJA, _
+            Me.pnlKonzept, Me.pnlLeistung, Me.pnlSonstige, Me.pnlSpeziell, Me.pnlWechselrichterAuswahl, _
             Me.rbTransformatortypUndefiniert, Me.tbUeberdimensionierung, Me.txtAClVon, Me.txtAbsoluteMax, Me.txtLeistungMax, Me.txtLeistungMin, _
             Me.txtMPPTMax, Me.txtMPPTMin, Me.txtPreisMax, Me.txtPreisMin}
         Dim l_Index As Integer = 0
