@@ -891,6 +891,20 @@ Partial Public Class FrmWechselrichter
             l_Index += 1
         Next
 
+
+        ' Die Ereignisse, deren Behandlung die Teile unter dem Namen Steuerelement_Ereignis schreiben.
+        AddHandler Me.buEditNichtEigeneWR.Click, AddressOf Me.buEditNichtEigeneWR_Click
+        AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
+        AddHandler Me.tb_AnzahlMppTracker.LostFocus, AddressOf Me.tb_AnzahlMppTracker_LostFocus
+        AddHandler Me.buLaenderfreigabe.Click, AddressOf Me.buLaenderfreigabe_Click
+        AddHandler Me.lvListeOverview.DoubleClick, AddressOf Me.lvListeOverview_DoubleClick
+        AddHandler Me.buCopy.Click, AddressOf Me.buCopy_Click
+        AddHandler Me.buLoeschen.Click, AddressOf Me.buLoeschen_Click
+        AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
+        AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
+        AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
+        AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
+
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(1060, 700)
         Me.Name = "FrmWechselrichter"

@@ -109,10 +109,6 @@ Partial Class UserFilterWechselrichter
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.SuspendLayout()
-        Me.SplitContainerUserfilterWechselrichterListeBearbeitung = New System.Windows.Forms.SplitContainer()
-        Me.SplitContainerUserfilterWechselrichterListeBearbeitung.Name = "SplitContainerUserfilterWechselrichterListeBearbeitung"
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
 
         Me.comboDCFreischalter = New Galnelio.Controls.ComboBoxLanguage()
         Me.comboDCFreischalter.Name = "comboDCFreischalter"
@@ -176,6 +172,12 @@ Partial Class UserFilterWechselrichter
         Me.labDatenbank.Name = "labDatenbank"
         Me.cbHerstellerWr = New System.Windows.Forms.CheckBox()
         Me.cbHerstellerWr.Name = "cbHerstellerWr"
+        Me.SplitContainer_UserFilterWR = New System.Windows.Forms.SplitContainer()
+        Me.SplitContainer_UserFilterWR.Name = "SplitContainer_UserFilterWR"
+        Me.panFilter = New System.Windows.Forms.Panel()
+        Me.panFilter.Name = "panFilter"
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Panel1.Name = "Panel1"
         Me.buAuswahlAlle = New Galnelio.Controls.ButtonLanguage()
         Me.buAuswahlAlle.Name = "buAuswahlAlle"
         Me.buAuswahlKeine = New Galnelio.Controls.ButtonLanguage()
@@ -188,20 +190,96 @@ Partial Class UserFilterWechselrichter
         Me.buAuslegungsgrenzenBearbeiten.Name = "buAuslegungsgrenzenBearbeiten"
         Me.lvHersteller = New Galnelio.Controls.ListView()
         Me.lvHersteller.Name = "lvHersteller"
+        Me.panWRHersteller = New System.Windows.Forms.Panel()
+        Me.panWRHersteller.Name = "panWRHersteller"
+        Me.panAkkukompatibel = New System.Windows.Forms.Panel()
+        Me.panAkkukompatibel.Name = "panAkkukompatibel"
+        Me.panWRTechnologie = New System.Windows.Forms.Panel()
+        Me.panWRTechnologie.Name = "panWRTechnologie"
+        Me.panMontageort = New System.Windows.Forms.Panel()
+        Me.panMontageort.Name = "panMontageort"
+        Me.panACNennleistung = New System.Windows.Forms.Panel()
+        Me.panACNennleistung.Name = "panACNennleistung"
+        Me.panDCNennleistung = New System.Windows.Forms.Panel()
+        Me.panDCNennleistung.Name = "panDCNennleistung"
+        Me.panDCFreischalter = New System.Windows.Forms.Panel()
+        Me.panDCFreischalter.Name = "panDCFreischalter"
+        Me.panDatenbankstand = New System.Windows.Forms.Panel()
+        Me.panDatenbankstand.Name = "panDatenbankstand"
         Me.comboFilterWaehlen = New Galnelio.Controls.ComboBoxLanguage()
         Me.comboFilterWaehlen.Name = "comboFilterWaehlen"
+        Me.pan_Buttons = New System.Windows.Forms.Panel()
+        Me.pan_Buttons.Name = "pan_Buttons"
         Me.buFilterLoeschen = New Galnelio.Controls.ButtonLanguage()
         Me.buFilterLoeschen.Name = "buFilterLoeschen"
+        Me.tt_Auslegungsgrenzen = New System.Windows.Forms.ToolTip(Me.components)
+        Me.panAktuell = New System.Windows.Forms.Panel()
+        Me.panAktuell.Name = "panAktuell"
+        Me.cbAktuell = New System.Windows.Forms.CheckBox()
+        Me.cbAktuell.Name = "cbAktuell"
+        Me.labAktuell = New Galnelio.Controls.LabelLanguage()
+        Me.labAktuell.Name = "labAktuell"
         Me.comboAktuell = New Galnelio.Controls.ComboBoxLanguage()
         Me.comboAktuell.Name = "comboAktuell"
+        Me.panACPhasenAnzahl = New System.Windows.Forms.Panel()
+        Me.panACPhasenAnzahl.Name = "panACPhasenAnzahl"
+        Me.cbAnzahlACPhasen = New System.Windows.Forms.CheckBox()
+        Me.cbAnzahlACPhasen.Name = "cbAnzahlACPhasen"
+        Me.labAnzahlACPhasen = New Galnelio.Controls.LabelLanguage()
+        Me.labAnzahlACPhasen.Name = "labAnzahlACPhasen"
         Me.comboAnzahlACPhasen = New Galnelio.Controls.ComboBoxLanguage()
         Me.comboAnzahlACPhasen.Name = "comboAnzahlACPhasen"
-        Me.cbVorhandenenFilterVerwenden = New CheckBox()
+        Me.panFilterManuell = New System.Windows.Forms.Panel()
+        Me.panFilterManuell.Name = "panFilterManuell"
+        Me.cbVorhandenenFilterVerwenden = New System.Windows.Forms.CheckBox()
         Me.cbVorhandenenFilterVerwenden.Name = "cbVorhandenenFilterVerwenden"
-        Me.cbRueckstromsicherung = New CheckBox()
+        Me.labArtdesFilters = New Galnelio.Controls.LabelLanguage()
+        Me.labArtdesFilters.Name = "labArtdesFilters"
+        Me.tt_GewaehlteHersteller = New System.Windows.Forms.ToolTip(Me.components)
+        Me.cm_hersteller = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.cm_hersteller.Name = "cm_hersteller"
+        Me.AlleAuswaehlenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AlleAuswaehlenToolStripMenuItem.Name = "AlleAuswaehlenToolStripMenuItem"
+        Me.KeinenAuswaehlenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.KeinenAuswaehlenToolStripMenuItem.Name = "KeinenAuswaehlenToolStripMenuItem"
+        Me.AuswahlUmkehrenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AuswahlUmkehrenToolStripMenuItem.Name = "AuswahlUmkehrenToolStripMenuItem"
+        Me.panRueckstromschutz = New System.Windows.Forms.Panel()
+        Me.panRueckstromschutz.Name = "panRueckstromschutz"
+        Me.cbRueckstromsicherung = New System.Windows.Forms.CheckBox()
         Me.cbRueckstromsicherung.Name = "cbRueckstromsicherung"
+        Me.labRueckstromsicherung = New Galnelio.Controls.LabelLanguage()
+        Me.labRueckstromsicherung.Name = "labRueckstromsicherung"
         Me.tbCosPhi = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbCosPhi.Name = "tbCosPhi"
+        Me.panCosPhi = New System.Windows.Forms.Panel()
+        Me.panCosPhi.Name = "panCosPhi"
+        Me.cbCosPhi = New System.Windows.Forms.CheckBox()
+        Me.cbCosPhi.Name = "cbCosPhi"
+        Me.labCosPhi = New Galnelio.Controls.LabelLanguage()
+        Me.labCosPhi.Name = "labCosPhi"
+        Me.panEinspeiseregelung = New System.Windows.Forms.Panel()
+        Me.panEinspeiseregelung.Name = "panEinspeiseregelung"
+        Me.cbEinspeiseregelung = New System.Windows.Forms.CheckBox()
+        Me.cbEinspeiseregelung.Name = "cbEinspeiseregelung"
+        Me.labEinspeiseregelung = New Galnelio.Controls.LabelLanguage()
+        Me.labEinspeiseregelung.Name = "labEinspeiseregelung"
+        Me.comboEinspeiseregelung = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboEinspeiseregelung.Name = "comboEinspeiseregelung"
+        Me.buQuickTipCosPhi = New Galnelio.Controls.ButtonLanguage()
+        Me.buQuickTipCosPhi.Name = "buQuickTipCosPhi"
+        Me.btn_FilterAnpassen = New Galnelio.Controls.ButtonLanguage()
+        Me.btn_FilterAnpassen.Name = "btn_FilterAnpassen"
+        Me.panZenlalioWechselrichter = New System.Windows.Forms.Panel()
+        Me.panZenlalioWechselrichter.Name = "panZenlalioWechselrichter"
+        Me.cbNurZenlalioWechselrichter = New System.Windows.Forms.CheckBox()
+        Me.cbNurZenlalioWechselrichter.Name = "cbNurZenlalioWechselrichter"
+        Me.labNurZenlalioWechselrichter = New Galnelio.Controls.LabelLanguage()
+        Me.labNurZenlalioWechselrichter.Name = "labNurZenlalioWechselrichter"
+        Me.SplitContainerUserfilterWechselrichterListeBearbeitung = New System.Windows.Forms.SplitContainer()
+        Me.SplitContainerUserfilterWechselrichterListeBearbeitung.Name = "SplitContainerUserfilterWechselrichterListeBearbeitung"
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ComboAkkuVerbindung = New Galnelio.Controls.ComboBoxLanguage()
         Me.ComboAkkuVerbindung.Name = "ComboAkkuVerbindung"
         Me.UserFilterWechselrichter_MMPTYP = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -395,31 +473,41 @@ Partial Class UserFilterWechselrichter
         Me.txtPreisMin = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.txtPreisMin.Name = "txtPreisMin"
 
+        ' Das Kontextmenü der Wechselrichterliste: alle, keinen gewählten, Auswahl umkehren.
+        Me.cm_hersteller.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AlleAuswaehlenToolStripMenuItem, Me.KeinenAuswaehlenToolStripMenuItem, Me.AuswahlUmkehrenToolStripMenuItem})
+        Me.lvListe.ContextMenuStrip = Me.cm_hersteller
+
         Dim l_Steuerelemente As System.Windows.Forms.Control() = {
-            Me.SplitContainerUserfilterWechselrichterListeBearbeitung, Me.comboDCFreischalter, Me.labDCNennLeistung, Me.tbDCNennLeistungVon, Me.tbDCNennLeistungBis, Me.labACNennLeistung, Me.tbACNennLeistungVon, _
+            Me.comboDCFreischalter, Me.labDCNennLeistung, Me.tbDCNennLeistungVon, Me.tbDCNennLeistungBis, Me.labACNennLeistung, Me.tbACNennLeistungVon, _
             Me.tbACNennLeistungBis, Me.cbACNennLeistung, Me.labDCFreischalter, Me.cbDCFreischalter, Me.cbDCNennLeistung, Me.buFilterSpeichern, _
             Me.buFilterAnwenden, Me.lvListe, Me.buFilterReset, Me.comboIndoorOutdoor, Me.labIndoorOutdoor, Me.cbIndoorOutdoor, _
             Me.comboTechnologie, Me.labTechnologie, Me.cbTechnologie, Me.comboAkkukompatibel, Me.labAkkukompatibel, Me.cbAkkukompatibel, _
             Me.comboDCOptimizer, Me.labDCOptimizer, Me.comboWrMitAkku, Me.labWrMitAkku, Me.comboDatenbank, Me.labDatenbank, _
-            Me.cbHerstellerWr, Me.buAuswahlAlle, Me.buAuswahlKeine, Me.labAnzahlWechselrichterFuerAuslegung, Me.buAuslegungStarten, Me.buAuslegungsgrenzenBearbeiten, _
-            Me.lvHersteller, Me.comboFilterWaehlen, Me.buFilterLoeschen, Me.comboAktuell, Me.comboAnzahlACPhasen, Me.cbVorhandenenFilterVerwenden, _
-            Me.cbRueckstromsicherung, Me.tbCosPhi, Me.ComboAkkuVerbindung, Me.UserFilterWechselrichter_MMPTYP, Me.UserFilterWechselrichter_MaxAbweichungVomMPCheckBox, Me.UserFilterWechselrichter_MaxAbweichungVomMPTextBox, _
-            Me.UserFilterWechselrichter_ModulOptimum, Me.UserFilterWechselrichter_NurAusgewählteWR, Me.UserFilterWechselrichter_PreisProWattBooleanSwitch, Me.UserFilterWechselrichter_PreisProWattTextBox, Me.UserFilterWechselrichter_PreisUnterschieddBooleanSwitch, Me.UserFilterWechselrichter_PreisUnterschieddTextBox, _
-            Me.UserFilterWechselrichter_StringOptimum, Me.btn_InvertListView, Me.cbACLeistung, Me.cbACMax, Me.cbACMin, Me.cbAbsoluteMaxlimitie, _
-            Me.cbAuslegungVerwendeSolarEdge, Me.cbBevoRzugeSpeicherWR, Me.cbLaenderfreigabe, Me.cbMpptMin, Me.cbUeberdimensionierung, Me.cbWRMitAkku, _
-            Me.cbWandlung, Me.cblaender, Me.cbnachLeistungFiltern, Me.cbxAnzahlMPPT, Me.cbxMPPTracker, Me.cbxNEA, _
-            Me.cbxSollWR, Me.chkAkkukompatibel, Me.ckbxNurAusgewaehlte, Me.ckbxmitTransformator, Me.ckbxohneTransformator, Me.cobBatterie, _
-            Me.cobDatenbank, Me.cobDreiphasen, Me.cobEinspeiseRegelung, Me.cobLognetzklasse, Me.cobNSR, Me.cobSolarEdgeOptimierer, _
-            Me.cobSpeicher, Me.cobWallbox, Me.labAktuellerFilter, Me.lblAkkuVerbindung, Me.lblAngebotskWpSIST, _
-            Me.lblDimensionierungsfaktor, Me.lblDimensionierungsfaktorHinweis, Me.lblFilterAnpassen, Me.lblHinweisSpeicher, Me.lstCosPhietLokal, Me.m_AnzahlMPPT, _
-            Me.m_AnzahlMPPTAktiv, Me.m_Demomodus, Me.m_Kaskadierung, Me.m_KaskadierungAktiv, Me.m_MehrereMPP, Me.m_MehrereMPPAktiv, _
-            Me.m_Norm, Me.m_NormAktiv, Me.m_cboHerstellerAkku, Me.nudEinfuehrung, Me.panDCOptimizer, Me.panDatenbank, _
-            Me.panFilterButtons, Me.panFilterWaehlen, Me.panFilterZeilen, Me.panHerstellerWr, Me.panIndoorOutdoor, Me.panListe, _
-            Me.panTechnologie, Me.panWrMitAkku, Me.pnFilterWaehlen, Me.pnlAuslegungsgrenzenBearbeiten, Me.pnlAuswahl, Me.pnlBearbeitenKnoepfe, _
-            Me.pnlDimensionierungsfaktor, Me.pnlFilter, Me.pnlFilterListe, Me.pnlFilterParameter, Me.pnlGrenzenBearbeiten, Me.pnlHersteller, _
-            Me.pnlKonzept, Me.pnlLeistung, Me.pnlSonstige, Me.pnlSpeziell, Me.pnlWechselrichterAuswahl, _
-            Me.rbTransformatortypUndefiniert, Me.tbUeberdimensionierung, Me.txtAClVon, Me.txtAbsoluteMax, Me.txtLeistungMax, Me.txtLeistungMin, _
-            Me.txtMPPTMax, Me.txtMPPTMin, Me.txtPreisMax, Me.txtPreisMin}
+            Me.cbHerstellerWr, Me.SplitContainer_UserFilterWR, Me.panFilter, Me.Panel1, Me.buAuswahlAlle, Me.buAuswahlKeine, _
+            Me.labAnzahlWechselrichterFuerAuslegung, Me.buAuslegungStarten, Me.buAuslegungsgrenzenBearbeiten, Me.lvHersteller, Me.panWRHersteller, Me.panAkkukompatibel, _
+            Me.panWRTechnologie, Me.panMontageort, Me.panACNennleistung, Me.panDCNennleistung, Me.panDCFreischalter, Me.panDatenbankstand, _
+            Me.comboFilterWaehlen, Me.pan_Buttons, Me.buFilterLoeschen, Me.panAktuell, Me.cbAktuell, Me.labAktuell, _
+            Me.comboAktuell, Me.panACPhasenAnzahl, Me.cbAnzahlACPhasen, Me.labAnzahlACPhasen, Me.comboAnzahlACPhasen, Me.panFilterManuell, _
+            Me.cbVorhandenenFilterVerwenden, Me.labArtdesFilters, Me.panRueckstromschutz, Me.cbRueckstromsicherung, Me.labRueckstromsicherung, Me.tbCosPhi, _
+            Me.panCosPhi, Me.cbCosPhi, Me.labCosPhi, Me.panEinspeiseregelung, Me.cbEinspeiseregelung, Me.labEinspeiseregelung, _
+            Me.comboEinspeiseregelung, Me.buQuickTipCosPhi, Me.btn_FilterAnpassen, Me.panZenlalioWechselrichter, Me.cbNurZenlalioWechselrichter, Me.labNurZenlalioWechselrichter, _
+            Me.SplitContainerUserfilterWechselrichterListeBearbeitung, Me.ComboAkkuVerbindung, Me.UserFilterWechselrichter_MMPTYP, Me.UserFilterWechselrichter_MaxAbweichungVomMPCheckBox, Me.UserFilterWechselrichter_MaxAbweichungVomMPTextBox, Me.UserFilterWechselrichter_ModulOptimum, _
+            Me.UserFilterWechselrichter_NurAusgewählteWR, Me.UserFilterWechselrichter_PreisProWattBooleanSwitch, Me.UserFilterWechselrichter_PreisProWattTextBox, Me.UserFilterWechselrichter_PreisUnterschieddBooleanSwitch, Me.UserFilterWechselrichter_PreisUnterschieddTextBox, Me.UserFilterWechselrichter_StringOptimum, _
+            Me.btn_InvertListView, Me.cbACLeistung, Me.cbACMax, Me.cbACMin, Me.cbAbsoluteMaxlimitie, Me.cbAuslegungVerwendeSolarEdge, _
+            Me.cbBevoRzugeSpeicherWR, Me.cbLaenderfreigabe, Me.cbMpptMin, Me.cbUeberdimensionierung, Me.cbWRMitAkku, Me.cbWandlung, _
+            Me.cblaender, Me.cbnachLeistungFiltern, Me.cbxAnzahlMPPT, Me.cbxMPPTracker, Me.cbxNEA, Me.cbxSollWR, _
+            Me.chkAkkukompatibel, Me.ckbxNurAusgewaehlte, Me.ckbxmitTransformator, Me.ckbxohneTransformator, Me.cobBatterie, Me.cobDatenbank, _
+            Me.cobDreiphasen, Me.cobEinspeiseRegelung, Me.cobLognetzklasse, Me.cobNSR, Me.cobSolarEdgeOptimierer, Me.cobSpeicher, _
+            Me.cobWallbox, Me.labAktuellerFilter, Me.lblAkkuVerbindung, Me.lblAngebotskWpSIST, Me.lblDimensionierungsfaktor, Me.lblDimensionierungsfaktorHinweis, _
+            Me.lblFilterAnpassen, Me.lblHinweisSpeicher, Me.lstCosPhietLokal, Me.m_AnzahlMPPT, Me.m_AnzahlMPPTAktiv, Me.m_Demomodus, _
+            Me.m_Kaskadierung, Me.m_KaskadierungAktiv, Me.m_MehrereMPP, Me.m_MehrereMPPAktiv, Me.m_Norm, Me.m_NormAktiv, _
+            Me.m_cboHerstellerAkku, Me.nudEinfuehrung, Me.panDCOptimizer, Me.panDatenbank, Me.panFilterButtons, Me.panFilterWaehlen, _
+            Me.panFilterZeilen, Me.panHerstellerWr, Me.panIndoorOutdoor, Me.panListe, Me.panTechnologie, Me.panWrMitAkku, _
+            Me.pnFilterWaehlen, Me.pnlAuslegungsgrenzenBearbeiten, Me.pnlAuswahl, Me.pnlBearbeitenKnoepfe, Me.pnlDimensionierungsfaktor, Me.pnlFilter, _
+            Me.pnlFilterListe, Me.pnlFilterParameter, Me.pnlGrenzenBearbeiten, Me.pnlHersteller, Me.pnlKonzept, Me.pnlLeistung, _
+            Me.pnlSonstige, Me.pnlSpeziell, Me.pnlWechselrichterAuswahl, Me.rbTransformatortypUndefiniert, Me.tbUeberdimensionierung, Me.txtAClVon, _
+            Me.txtAbsoluteMax, Me.txtLeistungMax, Me.txtLeistungMin, Me.txtMPPTMax, Me.txtMPPTMin, Me.txtPreisMax, _
+            Me.txtPreisMin}
         Dim l_Index As Integer = 0
         For Each l_Steuerelement As System.Windows.Forms.Control In l_Steuerelemente
             l_Steuerelement.Location = New System.Drawing.Point(10 + (l_Index Mod 4) * 260, 10 + (l_Index \ 4) * 30)
@@ -427,6 +515,59 @@ Partial Class UserFilterWechselrichter
             Me.Controls.Add(l_Steuerelement)
             l_Index += 1
         Next
+
+        ' Die Ereignisse, deren Behandlung die Teile unter dem Namen Steuerelement_Ereignis schreiben.
+        AddHandler Me.tbDCNennLeistungBis.LostFocus, AddressOf Me.tbDCNennLeistungBis_LostFocus
+        AddHandler Me.tbACNennLeistungBis.LostFocus, AddressOf Me.tbACNennLeistungBis_LostFocus
+        AddHandler Me.tbACNennLeistungVon.LostFocus, AddressOf Me.tbACNennLeistungVon_LostFocus
+        AddHandler Me.buFilterLoeschen.Click, AddressOf Me.buFilterLoeschen_Click
+        AddHandler Me.comboFilterWaehlen.SelectedIndexChanged, AddressOf Me.comboFilterWaehlen_SelectedIndexChanged
+        AddHandler Me.labArtdesFilters.Click, AddressOf Me.labArtdesFilters_Click
+        AddHandler Me.cbVorhandenenFilterVerwenden.EnabledChanged, AddressOf Me.cbVorhandenenFilterVerwenden_EnabledChanged
+        AddHandler Me.lvHersteller.ItemChecked, AddressOf Me.lvHersteller_ItemChecked
+        AddHandler Me.buAuswahlAlle.Click, AddressOf Me.buAuswahlAlle_Click
+        AddHandler Me.buAuswahlKeine.Click, AddressOf Me.buAuswahlKeine_Click
+        AddHandler Me.comboFilterWaehlen.EnabledChanged, AddressOf Me.comboFilterWaehlen_EnabledChanged
+        AddHandler Me.comboFilterWaehlen.KeyUp, AddressOf Me.comboFilterWaehlen_KeyUp
+        AddHandler Me.AlleAuswaehlenToolStripMenuItem.Click, AddressOf Me.AlleAuswaehlenToolStripMenuItem_Click
+        AddHandler Me.KeinenAuswaehlenToolStripMenuItem.Click, AddressOf Me.KeinenAuswaehlenToolStripMenuItem_Click
+        AddHandler Me.AuswahlUmkehrenToolStripMenuItem.Click, AddressOf Me.AuswahlUmkehrenToolStripMenuItem_Click
+        AddHandler Me.lvListe.KeyDown, AddressOf Me.lvListe_KeyDown
+        AddHandler Me.btn_FilterAnpassen.Click, AddressOf Me.btn_FilterAnpassen_Click
+        AddHandler Me.comboTechnologie.SelectedIndexChanged, AddressOf Me.comboTechnologie_SelectedIndexChanged
+        AddHandler Me.buQuickTipCosPhi.Click, AddressOf Me.buQuickTipCosPhi_Click
+        AddHandler Me.cbACNennLeistung.CheckedChanged, AddressOf Me.cbACNennLeistung_CheckedChanged
+        AddHandler Me.cbDCNennLeistung.CheckedChanged, AddressOf Me.cbDCNennLeistung_CheckedChanged
+        AddHandler Me.cbDCFreischalter.CheckedChanged, AddressOf Me.cbDCFreischalter_CheckedChanged
+        AddHandler Me.cbIndoorOutdoor.CheckedChanged, AddressOf Me.cbIndoorOutdoor_CheckedChanged
+        AddHandler Me.cbAnzahlACPhasen.CheckedChanged, AddressOf Me.cbAnzahlACPhasen_CheckedChanged
+        AddHandler Me.cbAkkukompatibel.CheckedChanged, AddressOf Me.cbAkkukompatibel_CheckedChanged
+        AddHandler Me.cbTechnologie.CheckedChanged, AddressOf Me.cbTechnologie_CheckedChanged
+        AddHandler Me.cbAktuell.CheckedChanged, AddressOf Me.cbAktuell_CheckedChanged
+        AddHandler Me.cbCosPhi.CheckedChanged, AddressOf Me.cbCosPhi_CheckedChanged
+        AddHandler Me.labACNennLeistung.Click, AddressOf Me.labACNennLeistung_Click
+        AddHandler Me.labDCNennLeistung.Click, AddressOf Me.labDCNennLeistung_Click
+        AddHandler Me.labDCFreischalter.Click, AddressOf Me.labDCFreischalter_Click
+        AddHandler Me.labAnzahlACPhasen.Click, AddressOf Me.labAnzahlACPhasen_Click
+        AddHandler Me.buAuslegungStarten.Click, AddressOf Me.buAuslegungStarten_Click
+        AddHandler Me.buFilterSpeichern.Click, AddressOf Me.buFilterSpeichern_Click
+        AddHandler Me.buFilterAnwenden.Click, AddressOf Me.buFilterAnwenden_Click
+        AddHandler Me.buFilterReset.Click, AddressOf Me.buFilterReset_Click
+        AddHandler Me.labIndoorOutdoor.Click, AddressOf Me.labIndoorOutdoor_Click
+        AddHandler Me.labTechnologie.Click, AddressOf Me.labTechnologie_Click
+        AddHandler Me.labAkkukompatibel.Click, AddressOf Me.labAkkukompatibel_Click
+        AddHandler Me.labAktuell.Click, AddressOf Me.labAktuell_Click
+        AddHandler Me.labCosPhi.Click, AddressOf Me.labCosPhi_Click
+        AddHandler Me.cbHerstellerWr.CheckedChanged, AddressOf Me.cbHerstellerWr_CheckedChanged
+        AddHandler Me.lvHersteller.EnabledChanged, AddressOf Me.lvHersteller_EnabledChanged
+        AddHandler Me.tbDCNennLeistungVon.LostFocus, AddressOf Me.tbDCNennLeistungVon_LostFocus
+        AddHandler Me.buAuslegungsgrenzenBearbeiten.Click, AddressOf Me.buAuslegungsgrenzenBearbeiten_Click
+        AddHandler Me.labRueckstromsicherung.Click, AddressOf Me.labRueckstromsicherung_Click
+        AddHandler Me.labNurZenlalioWechselrichter.Click, AddressOf Me.labNurZenlalioWechselrichter_Click
+        AddHandler Me.lvListe.ItemChecked, AddressOf Me.lvListe_ItemChecked
+        AddHandler Me.cbEinspeiseregelung.CheckedChanged, AddressOf Me.cbEinspeiseregelung_CheckedChanged
+        AddHandler Me.labEinspeiseregelung.Click, AddressOf Me.labEinspeiseregelung_Click
+        AddHandler Me.comboEinspeiseregelung.SelectedIndexChanged, AddressOf Me.comboEinspeiseregelung_SelectedIndexChanged
 
         Me.AutoScroll = True
         Me.Name = "UserFilterWechselrichter"
