@@ -472,6 +472,8 @@ Namespace Galnelio.Artikel
         Public Property AnzahlMaxModuleProString As Integer() = New Integer() {}
         Public Property IstAuslaufmodell As Boolean
         Public Property IstWRGerechnet As Boolean
+        ''' <summary>Mit dem PV-Speicher, den die Speichermaske bearbeitet, kombinierbar (FrmPVSpeicher setzt es mit dem Häkchen).</summary>
+        Public Property Kompatibel As Boolean
         Public Property AnzahlProWR As Integer
         Public Property Ausgangsart As String = String.Empty
         Public Property Netzeinspeisetyp As String = String.Empty
