@@ -106,6 +106,39 @@ Namespace GUI.Auslegung
             If p_Liste IsNot Nothing Then schreibeListView(p_Liste.ToArray())
         End Sub
 
+        ''' <summary>
+        ''' Die gespeicherten Einstellungen laden: die Empfänger von eventWerteLaden füllen die gespeicherten
+        ''' Filter, den Filter, die gewählten Artikelnummern und die Leistungsgrenzen; Filter und Auswahl kommen
+        ''' in die Steuerelemente.
+        ''' </summary>
+        Private Sub ladeEinstellungen()
+            Dim l_Filter As Galnelio.PVGenerator.FilterWechselrichter = Nothing
+            Dim l_Artikelnummern As List(Of String) = Nothing
+            RaiseEvent eventWerteLaden(Me, m_GespeicherteFilter, l_Filter, l_Artikelnummern, m_minValueACNennleistung, m_maxValueACNennleistung, m_minValueDCNennleistung, m_maxValueDCNennleistung, m_minValueACNennleistung_Total, m_maxValueACNennleistung_Total)
+            If l_Filter IsNot Nothing Then schreibeFilterWechselrichterAufGUI(l_Filter)
+            If l_Artikelnummern IsNot Nothing Then setGewaehlteWechselrichterArtikelnummern(l_Artikelnummern)
+        End Sub
+
+        ''' <summary>Beim Verlassen der Seite die Werte der Steuerelemente als Filter zurückschreiben (SaveMe).</summary>
+        Private Sub initFilterParametersInFilter()
+            SaveMe()
+        End Sub
+
+        ''' <summary>Die Wechselrichterliste nach dem Filter der Steuerelemente neu füllen.</summary>
+        Private Sub filtern()
+            fillListView(getGefilterteWechselrichter())
+        End Sub
+
+        ''' <summary>Die Anlagenleistung des Projekts in kWp.</summary>
+        Private Function getAnlagenleistung() As Double
+            Return ModPVscout.g_projekt.Anlagenleistung_kWp
+        End Function
+
+        ''' <summary>Größe und Lage der Filterfelder an die Breite anpassen (setWRFilterSize).</summary>
+        Private Sub UserFilterWechselrichter_Resize(ByVal p_Sender As Object, ByVal p_e As EventArgs)
+            setWRFilterSize()
+        End Sub
+
         Private Function getListe() As List(Of PVscout.Artikel.Wechselrichter)
             Return getWechselrichterListe()
         End Function
