@@ -87,6 +87,11 @@ Partial Public Class FrmWechselrichter
     Private ReadOnly ascii13 As String = Chr(13)
     Private ReadOnly ascii10 As String = Chr(10)
 
+    ''' <summary>Den Wechselrichter zum Bearbeiten in die Felder schreiben (Nothing: Standardwechselrichter).</summary>
+    Private Sub FrmWechselrichterEdit(ByVal p_WR As PVscout.Artikel.Wechselrichter)
+        setzeWechselrichter(p_WR)
+    End Sub
+
 #Region "Wirkungsgradkurven"
 
     ' Ob ein Punkt der zweiten Wirkungsgradkurve eingetragen ist.
