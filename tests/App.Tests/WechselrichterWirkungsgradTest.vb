@@ -28,6 +28,20 @@ Public Class WechselrichterWirkungsgradTest
     End Sub
 
     ''' <summary>
+    ''' Die Kurven, die die Wechselrichtermaske bei kleinster und größter Eingangsspannung einträgt
+    ''' (ListeWirkungsgradkurve1/2.Add), sind Kurven je Eingangsspannung, mit denen die Auslegung rechnet.
+    ''' </summary>
+    <Fact>
+    Public Sub Kurven_der_Maske_zaehlen_fuer_den_Wirkungsgrad()
+        Dim wr As New PVscout.Artikel.Wechselrichter()
+        wr.ListeWirkungsgradkurve1.Add(New WechselrichterWirkungsgradkurve(200D, 90.0F, 93.0F, 95.0F, 96.0F, 97.0F, 96.0F))
+        wr.ListeWirkungsgradkurve2.Add(New WechselrichterWirkungsgradkurve(600D, 91.0F, 94.0F, 96.0F, 97.0F, 98.0F, 97.0F))
+        Assert.Equal(2, wr.ListWirkungsgradkurve.Count)
+        ' 550 V liegt näher an 600 V; 50 % Last ist ein Punkt dieser Kurve: 98,0 %
+        Assert.Equal(98D, wr.calcWirkungsgrad_Prozent(50D, 550D, 10))
+    End Sub
+
+    ''' <summary>
     ''' Für die Verkabelung (Verschaltung.2: zwei Verschaltungen sind gleich verkabelt) zählen die Zahl
     ''' der MPP-Tracker, die Klemmen je Tracker und der DC-Freischalter, nicht die Artikelnummer.
     ''' </summary>

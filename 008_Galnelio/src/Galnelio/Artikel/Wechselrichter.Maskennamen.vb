@@ -484,8 +484,6 @@ Namespace Galnelio.Artikel
         Public Property ListeLeistungskurvePacNenn As New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
         Public Property ListeLeistungskurve1IPN As New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
         Public Property ListeLeistungskurvePdcmax As New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
-        Public Property ListeWirkungsgradkurve1 As New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
-        Public Property ListeWirkungsgradkurve2 As New List(Of Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
 
         ' Datenblattwerte der älteren Maske (FrmWechselrichter.5) und des CSV-Exports (ModPVscout.7)
         Public Property Trafowandler_RC_Gleichrichter As Boolean
@@ -539,6 +537,35 @@ Namespace Galnelio.Artikel
         Public Property Ende As String = String.Empty
         Public Property EingangskonfigurationNote As String = String.Empty
         Public Property WichtigNote As String = String.Empty
+
+        ''' <summary>
+        ''' Die Wirkungsgradkurven, die die Maske bei kleinster und größter Eingangsspannung einträgt
+        ''' (PVscout/FrmWechselrichter.3): jede hinzugefügte Kurve kommt zu den Kurven je Eingangsspannung
+        ''' (ArrWechselrichterWirkungsgradkurven), mit denen die Auslegung rechnet.
+        ''' </summary>
+        Public ReadOnly Property ListeWirkungsgradkurve1 As Wirkungsgradkurven
+            Get
+                Return New Wirkungsgradkurven(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property ListeWirkungsgradkurve2 As Wirkungsgradkurven
+            Get
+                Return New Wirkungsgradkurven(Me)
+            End Get
+        End Property
+
+        Public Class Wirkungsgradkurven
+            Private ReadOnly m_Wechselrichter As Wechselrichter
+
+            Public Sub New(ByVal p_Wechselrichter As Wechselrichter)
+                m_Wechselrichter = p_Wechselrichter
+            End Sub
+
+            Public Sub Add(ByVal p_Kurve As Galnelio.Datentypen.WechselrichterWirkungsgradkurve)
+                m_Wechselrichter.Wirkungsgradkurve = p_Kurve
+            End Sub
+        End Class
 
         ''' <summary>Deutsche und englische Bezeichnung (bez.de ist die Bezeichnung, bez.en BezeichnungEN).</summary>
         Public ReadOnly Property bez As Bezeichnungstexte
