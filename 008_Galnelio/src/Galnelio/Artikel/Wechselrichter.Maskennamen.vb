@@ -332,6 +332,36 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
+        ''' <summary>
+        ''' Die Zahl der MPP-Tracker, wie die Maske sie einträgt: setzen legt so viele Tracker an
+        ''' (ListMPPTracker), lesen zählt sie.
+        ''' </summary>
+        Public Property MPPTrackerMPPI As Integer
+            Get
+                Return AnzahlMppTracker
+            End Get
+            Set(value As Integer)
+                ListMPPTracker = New List(Of Galnelio.Interface.Elektrik.IMPPTracker)
+                For i As Integer = 1 To value
+                    ListMPPTracker.Add(New Galnelio.Datentypen.MPPTracker())
+                Next
+            End Set
+        End Property
+
+        ''' <summary>Die größte DC-Leistung je MPP-Tracker in W: gilt für jeden Tracker.</summary>
+        Public Property MPPTrackerMaxMPP As Decimal
+            Get
+                If ListMPPTracker Is Nothing OrElse ListMPPTracker.Count = 0 OrElse ListMPPTracker(0) Is Nothing Then Return 0D
+                Return ListMPPTracker(0).PdcMax_W
+            End Get
+            Set(value As Decimal)
+                If ListMPPTracker Is Nothing Then Return
+                For Each l_Tracker As Galnelio.Interface.Elektrik.IMPPTracker In ListMPPTracker
+                    If l_Tracker IsNot Nothing Then l_Tracker.PdcMax_W = value
+                Next
+            End Set
+        End Property
+
         Public ReadOnly Property Einspeisephasen As Integer
             Get
                 Return AnzahlEinspeisephasen
@@ -455,8 +485,6 @@ Namespace Galnelio.Artikel
         Public Property UAusgangsspannung As Decimal
         Public Property FrequenzNenn As Decimal
         Public Property ML As Decimal
-        Public Property MPPTrackerMPPI As Integer
-        Public Property MPPTrackerMaxMPP As Decimal
         Public Property UmppMinbeiUacMax_V As Decimal
         Public Property SchutzartIP As Integer
         Public Property Artikelnummer_EigeneNummer As String = String.Empty
