@@ -454,18 +454,16 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public Property MitTrafo As Boolean
+        ''' <summary>Mit Transformator: die Bauart (WechselrichterTechnologie) ist TRAFO.</summary>
+        Public ReadOnly Property MitTrafo As Boolean
             Get
-                Return Transformator
+                Return WechselrichterTechnologie IsNot Nothing AndAlso WechselrichterTechnologie = Galnelio.Typ.WechselrichterTechnologie.TRAFO
             End Get
-            Set(value As Boolean)
-                Transformator = value
-            End Set
         End Property
 
         Public ReadOnly Property Trafo As Boolean
             Get
-                Return Transformator
+                Return MitTrafo
             End Get
         End Property
 
