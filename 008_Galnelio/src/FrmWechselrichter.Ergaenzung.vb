@@ -92,6 +92,18 @@ Partial Public Class FrmWechselrichter
         setzeWechselrichter(p_WR)
     End Sub
 
+    ''' <summary>Die Artikelsuche der Maske (upSuche), mit der StarteSuche die Herstellerliste durchsucht.</summary>
+    Private Function buscarArtikelSchmiede() As UserpartArtikelsuche
+        Return upSuche
+    End Function
+
+    ''' <summary>Die Überschrift der Rückfragen: der Titel der Maske.</summary>
+    Private ReadOnly Property m_CaptionOfMessageBox As String
+        Get
+            Return Me.Text
+        End Get
+    End Property
+
 #Region "Wirkungsgradkurven"
 
     ' Ob ein Punkt der zweiten Wirkungsgradkurve eingetragen ist.

@@ -27,4 +27,9 @@ Partial Public Class FrmWechselrichter
         Public Const Check_ptara As String = "Check_ptara"
     End Class
 
+    ''' <summary>Textschlüssel der Rückfragen beim Übernehmen (FrmWechselrichter.6), jeder mit seinem eigenen Namen.</summary>
+    Private NotInheritable Class sprache
+        Public Const TXT_WECHSELRICHTER_bereitsVorhanden As String = "TXT_WECHSELRICHTER_bereitsVorhanden"
+    End Class
+
 End Class
