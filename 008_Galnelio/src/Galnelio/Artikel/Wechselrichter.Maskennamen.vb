@@ -299,15 +299,6 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
-        Public Property hst As String
-            Get
-                Return Hersteller
-            End Get
-            Set(value As String)
-                Hersteller = value
-            End Set
-        End Property
-
         Public Property GarantiePeriod As Integer
             Get
                 Return Garantie
@@ -489,6 +480,8 @@ Namespace Galnelio.Artikel
         Public Property BezeichnungEN As String = String.Empty
         Public Property BezeichnungFileName As String = String.Empty
         Public Property EigenschaftIDs As String = String.Empty
+        ''' <summary>Der Benutzer, dem eine Kopie gehört (PVscout/FrmWechselrichter.2 setzt ihn beim Kopieren).</summary>
+        Public Property hst As String = String.Empty
         Public Property ObjectID As Integer?
         Public Property Variante As String = String.Empty
         Public Property isLeistungsStufen As Boolean
