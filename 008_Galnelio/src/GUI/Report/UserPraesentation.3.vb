@@ -35,14 +35,14 @@ Namespace GUI.Report
                                     ' The description stays on the user-control background while
                                     ' the value and unit parts take the input colour, so the
                                     ' editable part stands out.
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Galnelio.Color.Farben.FarbeDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Farben.FarbeDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Farben.FarbeDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Farben.FarbeDesUserControls
                                     'Textbox
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Galnelio.Color.Farben.Farbe_Eingabe
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Farben.Farbe_Eingabe
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Farben.Farbe_Eingabe
 
-                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Farben.ForeColorDesUserControls
                                     ' Each control gets exactly one branch: the first matching
                                     ' type test wins, and the later tests are skipped.
                                     Continue For
@@ -51,8 +51,8 @@ Namespace GUI.Report
                                 If TypeOf subSubControl Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
                                     ' Only the description part is recoloured. The value and unit
                                     ' parts keep whatever colours they already have.
-                                    DirectCast(subSubControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionBackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                                    DirectCast(subSubControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionBackColor = Farben.FarbeDesUserControls
+                                    DirectCast(subSubControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionForeColor = Farben.ForeColorDesUserControls
 
 
                                     Continue For
@@ -60,13 +60,13 @@ Namespace GUI.Report
                                 If TypeOf subSubControl Is Galnelio.Controls.TextBox Then
                                     ' The test is on the Galnelio TextBox, but the colours
                                     ' are set through the System.Windows.Forms.TextBox cast.
-                                    DirectCast(subSubControl, System.Windows.Forms.TextBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                                    DirectCast(subSubControl, System.Windows.Forms.TextBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                                    DirectCast(subSubControl, System.Windows.Forms.TextBox).BackColor = Farben.Farbe_Eingabe
+                                    DirectCast(subSubControl, System.Windows.Forms.TextBox).ForeColor = Farben.ForeColorEingaben
                                     Continue For
                                 End If
                                 If TypeOf subSubControl Is Galnelio.Controls.ComboBox Then
-                                    DirectCast(subSubControl, Galnelio.Controls.ComboBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                                    DirectCast(subSubControl, Galnelio.Controls.ComboBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                                    DirectCast(subSubControl, Galnelio.Controls.ComboBox).BackColor = Farben.Farbe_Eingabe
+                                    DirectCast(subSubControl, Galnelio.Controls.ComboBox).ForeColor = Farben.ForeColorEingaben
                                 End If
 
                             Next subSubControl
@@ -77,88 +77,88 @@ Namespace GUI.Report
                         ' Order matters from here on. If a control passes more than one type test,
                         ' the earliest branch decides its colours.
                         If TypeOf subControl Is Galnelio.Controls.LabelDescriptionValueUnitLanguage Then
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Galnelio.Color.Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Farben.FarbeDesUserControls
                             'Textbox
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Galnelio.Color.Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Farben.Farbe_Eingabe
 
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.LabelDescriptionValueUnitLanguage Then
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Galnelio.Color.Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).BackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).TextBackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionBackColor = Farben.FarbeDesUserControls
                             'Textbox
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Galnelio.Color.Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).ValueBackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).UnitBackColor = Farben.Farbe_Eingabe
 
-                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelDescriptionValueUnitLanguage).DescriptionForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.ComboBox Then
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.NumericUpDown Then
-                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
 
                         If TypeOf subControl Is Galnelio.Controls.TextBox Then
-                            DirectCast(subControl, Galnelio.Controls.TextBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.TextBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.TextBox).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.TextBox).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
 
                         ' LabelLanguage is tested before Label. A control that passes both tests
                         ' gets this branch.
                         If TypeOf subControl Is Galnelio.Controls.LabelLanguage Then
-                            DirectCast(subControl, Galnelio.Controls.LabelLanguage).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.LabelLanguage).ForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelLanguage).BackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.LabelLanguage).ForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.Label Then
-                            DirectCast(subControl, Galnelio.Controls.Label).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.Label).ForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.Label).BackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.Label).ForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
-                            DirectCast(subControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionBackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionBackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.TextBoxDescValueUnitLanguage).DescriptionForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.TextBox Then
-                            DirectCast(subControl, Galnelio.Controls.TextBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.TextBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.TextBox).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.TextBox).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
                         If TypeOf subControl Is Galnelio.Controls.ComboBox Then
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Farben.ForeColorEingaben
 
                             Continue For
                         End If
 
                         If TypeOf subControl Is Galnelio.Controls.CheckBox Then
-                            DirectCast(subControl, Galnelio.Controls.CheckBox).BackColor = Galnelio.Color.Farben.ForeColorDesUserControls
-                            DirectCast(subControl, Galnelio.Controls.CheckBox).ForeColor = Galnelio.Color.Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.CheckBox).BackColor = Farben.ForeColorDesUserControls
+                            DirectCast(subControl, Galnelio.Controls.CheckBox).ForeColor = Farben.ForeColorDesUserControls
                             Continue For
                         End If
 
                         If TypeOf subControl Is Galnelio.Controls.ComboBox Then
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.ComboBox).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
 
                         If TypeOf subControl Is Galnelio.Controls.NumericUpDown Then
-                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).BackColor = Galnelio.Color.Farben.Farbe_Eingabe
-                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).ForeColor = Galnelio.Color.Farben.ForeColorEingaben
+                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).BackColor = Farben.Farbe_Eingabe
+                            DirectCast(subControl, Galnelio.Controls.NumericUpDown).ForeColor = Farben.ForeColorEingaben
                             Continue For
                         End If
 
@@ -166,8 +166,8 @@ Namespace GUI.Report
                         ' Unlike the branches above, it gets the user-control colour as background
                         ' and the input colour as text.
                         If TypeOf subControl Is System.Windows.Forms.TextBox Then
-                            DirectCast(subControl, System.Windows.Forms.TextBox).BackColor = Galnelio.Color.Farben.FarbeDesUserControls
-                            DirectCast(subControl, System.Windows.Forms.TextBox).ForeColor = Galnelio.Color.Farben.Farbe_Eingabe
+                            DirectCast(subControl, System.Windows.Forms.TextBox).BackColor = Farben.FarbeDesUserControls
+                            DirectCast(subControl, System.Windows.Forms.TextBox).ForeColor = Farben.Farbe_Eingabe
                             Continue For
                         End If
                     Next subControl
@@ -175,7 +175,7 @@ Namespace GUI.Report
 
             Next control
             'Steuerelemente vor dem 2.09.2010 , nachträglich
-            Me.pnlKunde.BackColor = Galnelio.Color.Farben.FarbeDerBedienerfuehrung
+            Me.pnlKunde.BackColor = Farben.FarbeDerBedienerfuehrung
 
             '-> 2.09.2010
 

@@ -26,7 +26,7 @@ Namespace GUI.Report
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungVerschattung)
 				' The spin box is only editable while its section is ticked. Unticking disables it
 				' but leaves its page count unchanged here.
-				setzeNumericUpDownEnabled(nudDachzeichnungVerschattung, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungVerschattung, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -35,7 +35,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungInfobloecke, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungInfobloecke)
-				setzeNumericUpDownEnabled(nudDachzeichnungInfobloecke, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungInfobloecke, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -47,7 +47,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungInnen, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungInnen)
-				setzeNumericUpDownEnabled(nudDachzeichnungBemassungInnen, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungBemassungInnen, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -57,12 +57,12 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussen, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussen)
-				setzeNumericUpDownEnabled(nudBemassungAussen, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungBemassungAussen, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
 		''' <summary>
-		''' This check box and nudBemassung drive the DruckeDachzeichnungBemassungAussenabmessungen
+		''' This check box and numDachzeichnungBemassung drive the DruckeDachzeichnungBemassungAussenabmessungen
 		''' entry, not DruckeDachzeichnungBemassungAussen. That one belongs to cbBemassungAussen.
 		''' </summary>
 		Private Sub cbBemassung_CheckedChanged(ByVal p_sender As Object, ByVal e As EventArgs)
@@ -71,7 +71,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussenabmessungen, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussenabmessungen)
-				setzeNumericUpDownEnabled(nudBemassung, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungBemassung, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -84,7 +84,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungKettenmass, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungKettenmass)
-				setzeNumericUpDownEnabled(nudDachzeichnungBemassungRelativAussen, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungBemassungKettenmass, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -94,7 +94,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungALUGrid, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungALUGrid)
-				setzeNumericUpDownEnabled(nudALUGrid, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungALUGrid, DirectCast(p_sender, CheckBoxLanguage).Checked)
 
 				' The identity check limits the cascade to cbDachzeichnungALUGrid, even if other
 				' check boxes are wired to this handler. Ticking it also ticks the main drawing
@@ -133,7 +133,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungFixZ, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungFixZ)
-				setzeNumericUpDownEnabled(nudFixZ, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungFixZ, DirectCast(p_sender, CheckBoxLanguage).Checked)
 
 				' Same cascade as the ALU grid: ticking cbDachzeichnungFixZ forces cbDachzeichnung
 				' on, and unticking leaves it alone.
@@ -152,7 +152,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungZenlalioInfo, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungZenlalioInfo)
-				setzeNumericUpDownEnabled(nudDachzeichnungZenlalioInfo, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numDachzeichnungZenlalioInfo, DirectCast(p_sender, CheckBoxLanguage).Checked)
 
 				' Same cascade: ticking cbDachzeichnungZenlalioInfo forces cbDachzeichnung on.
 				If p_sender Is cbDachzeichnungZenlalioInfo Then
@@ -170,7 +170,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMaterialliste, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMaterialliste)
-				setzeNumericUpDownEnabled(nudStuecklisteMaterialliste, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numStuecklisteMaterialliste, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -179,7 +179,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMateriallisteMitPreise, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMateriallisteMitPreise)
-				setzeNumericUpDownEnabled(nudStuecklisteMateriallisteMitPreise, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numStuecklisteMateriallisteMitPreise, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -195,7 +195,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitEingabeprotokoll, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitEingabeprotokoll)
-				setzeNumericUpDownEnabled(nudWirtschaftlichkeitEingabeprotokoll, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numWirtschaftlichkeitEingabeprotokoll, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -204,7 +204,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitFinanzplan, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitFinanzplan)
-				setzeNumericUpDownEnabled(nudWirtschaftlichkeitFinanzplan, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numWirtschaftlichkeitFinanzplan, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 
@@ -213,7 +213,7 @@ Namespace GUI.Report
 				setzeAnzahlSeiten(DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitLiqiditaetsplan, DirectCast(p_sender, Galnelio.Controls.NumericUpDown).Value)
 			Else
 				setzeDrucken(Me, DirectCast(p_sender, CheckBoxLanguage), DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitLiqiditaetsplan)
-				setzeNumericUpDownEnabled(nudWirtschaftlichkeitLiqiditaetsplan, DirectCast(p_sender, CheckBoxLanguage).Checked)
+				setzeNumericUpDownEnabled(numWirtschaftlichkeitLiqiditaetsplan, DirectCast(p_sender, CheckBoxLanguage).Checked)
 			End If
 		End Sub
 

@@ -54,5 +54,38 @@ Namespace GUI.Report
             p_label.Text = p_text
         End Sub
 
+        ''' <summary>Setzt ein Auswahlkästchen der Mappen-Vorauswahl, wenn es wählbar ist (wie checkOrUncheckAll).</summary>
+        Private Sub checkControl(ByVal p_check As Boolean, ByVal p_cb As CheckBoxLanguage)
+            If p_cb IsNot Nothing AndAlso p_cb.Enabled Then
+                p_cb.Checked = p_check
+            End If
+        End Sub
+
+        ''' <summary>Setzt oder löscht die Auswahlkästchen einer Gruppe (Doppelklick auf ihren Kopf), wie checkOrUncheckAll.</summary>
+        Private Sub toggleGroupBox(ByVal p_check As Boolean, ByVal p_grp As GroupBoxLanguage)
+            Me.checkOrUncheckAll(p_check, p_grp)
+        End Sub
+
+        Private m_AnzeigeRB As Boolean
+
+        ''' <summary>Ob die Seite in der RB-Anzeige steht; die Mappen-Vorauswahl verlässt sie zuerst.</summary>
+        Private Function isAnzeigeRB() As Boolean
+            Return m_AnzeigeRB
+        End Function
+
+        Private Sub SetAnzeigeRB(ByVal p_anzeigeRB As Boolean)
+            m_AnzeigeRB = p_anzeigeRB
+        End Sub
+
+        ''' <summary>Frischt die Anzeige der Auswahl und die Druckknöpfe nach, wie setButtonsDruckMoeglich.</summary>
+        Private Sub aktualisiereAuswahl()
+            Me.setButtonsDruckMoeglich()
+        End Sub
+
+        ''' <summary>Ein Auswahlkästchen hat sich geändert: die Auswahl wird nachgeführt.</summary>
+        Private Sub checkBoxen_CheckedChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
+            Me.aktualisiereAuswahl()
+        End Sub
+
     End Class
 End Namespace

@@ -172,5 +172,26 @@ Namespace GUI.Report
         Friend WithEvents pageVertragswerk As New Galnelio.Controls.Panel
         Friend WithEvents pageWirtschaftlichkeitBesondererAusbauOhneEEG As New Galnelio.Controls.Panel
 
+        ' Die Auswahlkästchen der Mappen-Vorauswahl (Teil 6), die Anzeige der Auswahl und ihre Bereiche.
+        Friend WithEvents checkKostenplan As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkOffe As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents check_Ertragsberechnung As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkKWR As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents check_Enersure As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkLageplan As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkAngebot As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkZERT_NL As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkZertVersElement As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkZertifikat As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents cbxPräsentation As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chkAnsprechpartner As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents check_ÜberblickBatterie As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents cB_LieferscheinBaumarkt As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents chk_Anwendungsbedingungen As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents checkEigeneAusdruckseite As New Galnelio.Controls.CheckBoxLanguage
+        Friend WithEvents labelSelected As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents panelAuswahl As New Galnelio.Controls.Panel
+        Friend WithEvents pnlKunde As New Galnelio.Controls.Panel
+
     End Class
 End Namespace

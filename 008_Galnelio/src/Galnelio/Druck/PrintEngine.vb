@@ -478,6 +478,11 @@ Namespace Galnelio.Druck
       zeichneText(p_text, p_font, Brushes.Black, textRechteck(p_text, p_font, p_rect), p_format)
     End Sub
 
+    Public Sub doPrintText(ByVal p_text As String, ByVal p_font As Font, ByVal p_brush As Brush, ByVal p_rect As RectangleF, ByVal p_format As StringFormat)
+      If m_g Is Nothing OrElse String.IsNullOrEmpty(p_text) OrElse p_font Is Nothing Then Return
+      zeichneText(p_text, p_font, p_brush, textRechteck(p_text, p_font, p_rect), p_format)
+    End Sub
+
     ''' <summary>Schreibt p_text mit p_format in das Rechteck, wie doPrintText.</summary>
     Public Sub doPrintString(ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_format As StringFormat)
       doPrintText(p_text, p_font, p_rect, p_format)

@@ -56,6 +56,62 @@ Namespace Galnelio.PVscout
             End Get
         End Property
 
+        ''' <summary>Ein Maß des Layouts (mm) in Zeichenkoordinaten, wie MillimeterInPixel.</summary>
+        Private Function ConvertMM(ByVal p_mm As Single) As Single
+            Return Me.MillimeterInPixel(p_mm)
+        End Function
+
+        ''' <summary>Ein Maß des Layouts (mm) im Druckbereich, wie MillimeterInPixel.</summary>
+        Private Function mmToDruckbereich(ByVal p_mm As Single) As Single
+            Return Me.MillimeterInPixel(p_mm)
+        End Function
+
+        ''' <summary>Die Größe, die der Text in der Schrift auf der Seite braucht (mm).</summary>
+        Private Function measureString(ByVal p_text As String, ByVal p_font As Font) As SizeF
+            Return PrintEngine.MeasureString(p_text, p_font)
+        End Function
+
+        ''' <summary>Die Zeichenfläche der aktuellen Seite.</summary>
+        Private ReadOnly Property m_Druck_Graphics As Graphics
+            Get
+                Return PrintEngine.Graphics
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Schreibt einen Eintrag in eine Zelle der Tabelle (Lage nach p_alignment); mit p_neueZeile
+        ''' rückt der Cursor wie bei Write in die nächste Zeile.
+        ''' </summary>
+        Private Sub druckeEintragInTabelle(ByVal p_text As String, ByVal p_font As Font, ByVal p_color As Color, ByVal p_x As Single, ByVal p_y As Single,
+                                           ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Write(p_text, p_font, p_color, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>
+        ''' Schreibt einen Tabellentext schwarz in seine Zelle. Die Lage in der Zelle gibt p_alignment;
+        ''' p_textAusrichtung (die Ausrichtung des Textes in sich) ist darin schon enthalten.
+        ''' </summary>
+        Private Sub druckeTabellenText(ByVal p_text As String, ByVal p_font As Font, ByVal p_textAusrichtung As VBVereinfacher.DrawStringAlignment, ByVal p_x As Single, ByVal p_y As Single,
+                                       ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Write(p_text, p_font, Color.Black, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>Schreibt einen Text mit dem Pinsel (einfarbig) in seine Zelle, wie druckeEintragInTabelle.</summary>
+        Private Sub druckeText(ByVal p_text As String, ByVal p_font As Font, ByVal p_brush As Brush, ByVal p_x As Single, ByVal p_y As Single,
+                               ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Dim farbe As Color = Color.Black
+            If TypeOf p_brush Is SolidBrush Then
+                farbe = DirectCast(p_brush, SolidBrush).Color
+            End If
+            Write(p_text, p_font, farbe, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>Schließt einen Block mit einer Leerzeile ab und lässt p_abstand (mm) zusätzlich frei.</summary>
+        Private Sub neueZeile(ByVal p_abstand As Single)
+            WriteTextLine()
+            m_CursorY += p_abstand
+        End Sub
+
     End Class
 
 End Namespace
