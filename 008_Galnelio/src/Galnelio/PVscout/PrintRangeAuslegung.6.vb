@@ -48,24 +48,24 @@ Partial Public Class PrintRangeAuslegung
         vausgangspunkt.zeichneYSteckerKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
             ' Labels are drawn only with cabling, right after the symbol and cable they belong to.
-            vausgangspunkt.beschrifteYStecker(Sprachtexte.HoleText(""), p_verkabelungZeichnenDrucken, p_verschaltung)
+            vausgangspunkt.beschrifteYStecker(Language.Sprachtexte.GetText(""), p_verkabelungZeichnenDrucken, p_verschaltung)
         End If
         vausgangspunkt.zeichneEinenMV(True, p_verschaltung)
         vausgangspunkt.zeichneZweiMVKabel(False, p_verkabelungZeichnenDrucken)
         vausgangspunkt.zeichneZweiMV(False, p_verschaltung)
         vausgangspunkt.zeichneMVKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteMV(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteMV(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneDCF(True, p_verschaltung)
         vausgangspunkt.zeichneDCFKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteDCF(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteDCF(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneWechselrichter(True, p_verschaltung)
         vausgangspunkt.zeichneWechselrichterKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteWechselrichter(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteWechselrichter(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneNetzanschluss(False)
 
@@ -173,22 +173,22 @@ Partial Public Class PrintRangeAuslegung
         ' The cable between the two meters is labelled only when cabling is printed.
         vausgangspunkt.zeichneZweiMVKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteZweiMVKabel(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteZweiMVKabel(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneZweiMV(True, p_verschaltung)
         vausgangspunkt.zeichneMVKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteZweiMV(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteZweiMV(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneDCF(True, p_verschaltung)
         vausgangspunkt.zeichneDCFKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteDCF(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteDCF(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneWechselrichter(True, p_verschaltung)
         vausgangspunkt.zeichneWechselrichterKabel(True, p_verkabelungZeichnenDrucken)
         If p_verkabelungZeichnenDrucken Then
-            vausgangspunkt.beschrifteWechselrichter(Sprachtexte.HoleText(""), p_verschaltung)
+            vausgangspunkt.beschrifteWechselrichter(Language.Sprachtexte.GetText(""), p_verschaltung)
         End If
         vausgangspunkt.zeichneNetzanschluss(False)
 

@@ -17,5 +17,20 @@ Partial Public Class PrintRangeAuslegung
         Return Galnelio.PVscout.PrintEngine.getHauptUeberschriftBySeite(p_Titel, p_immer OrElse PrintEngine.isCurrentPageFirstPageInRage())
     End Function
 
+    ''' <summary>
+    ''' Die Anzahl der parallelen Stränge rechts unten an den Strich einer Kabelstrecke, wie
+    ''' zeichneVerkablungsAnzahlStraenge.
+    ''' </summary>
+    Private Sub ZeichneAnzahlStraengeNachRechtsUntenAmLinierten(ByVal p_width As Single, ByVal p_anzahlStraenge As Integer)
+        Me.zeichneVerkablungsAnzahlStraenge(p_width, p_anzahlStraenge)
+    End Sub
+
+    ''' <summary>
+    ''' Die Bezeichnung einer Kabelstrecke unter ihren Strich, wie zeichneVerkabelungStreckeBezeichnung.
+    ''' </summary>
+    Private Sub ZeichneKabelstrangNachRechtsUntenAmLinierten(ByVal p_width As Single, ByVal p_StreckenBezeichnung As String)
+        Me.zeichneVerkabelungStreckeBezeichnung(p_width, p_StreckenBezeichnung)
+    End Sub
+
 End Class
 End Namespace
