@@ -130,7 +130,7 @@ Partial Public Class FrmAusdruckErweiterung
 
 
     Private Sub btnDelete_Click(sender As Object, e As EventArgs)
-        If ModMsgBox.MsgBox(KBB.getTranslation(""), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, System.String.Empty, 0UI, 0US, 0) = MsgBoxResult.Yes Then
+        If ModMsgBox.MsgBox(Galnelio.Language.Sprachtexte.getTranslation(""), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, System.String.Empty, 0UI, 0US, 0) = MsgBoxResult.Yes Then
             Dim index As Integer = -1
             ' Buttons are matched by their Name, so each delete button's name must stay unique.
             Select Case sender.Name
@@ -198,7 +198,7 @@ Partial Public Class FrmAusdruckErweiterung
     Private Sub btnHelp_Click(sender As Object, e As EventArgs)
         ' The notice is shown modeless, so the dialog stays usable. BringToFront keeps the notice
         ' above the dialog.
-        Dim msgForm As New FrmMsgBox(Me, KBB.getTranslation(""), MsgBoxStyle.Information, "")
+        Dim msgForm As New FrmMsgBox(Me, Galnelio.Language.Sprachtexte.getTranslation(""), MsgBoxStyle.Information, "")
         msgForm.Show()
         msgForm.BringToFront()
     End Sub

@@ -180,4 +180,7 @@ Partial Class FrmAusdruckErweiterung
         leseWerte()
     End Sub
 
+    ''' <summary>Der Pfad des Logos der eigenen Seite (gespeichert in DruckdatenEigeneSeiten.LogoPfad); kein Designer-Teil legt das Feld an.</summary>
+    Friend WithEvents tbLogoPfad As New Galnelio.Controls.TextBox
+
 End Class

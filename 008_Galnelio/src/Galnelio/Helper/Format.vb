@@ -46,6 +46,28 @@ Namespace Galnelio.Helper
             Return p_Zahl.ToString("N2")
         End Function
 
+        ''' <summary>
+        ''' Die Zahl mit einer Nachkommastelle, mit Tausendertrennzeichen der aktuellen Kultur.
+        ''' </summary>
+        Public Shared Function Format1Dezimal(ByVal p_Zahl As Decimal) As String
+            Return p_Zahl.ToString("N1")
+        End Function
+
+        ''' <summary>
+        ''' Wie Format2Dezimal(Decimal); CDec wirft OverflowException für NaN, Unendlich und Werte außerhalb
+        ''' des Decimal-Bereichs.
+        ''' </summary>
+        Public Shared Function Format2Dezimal(ByVal p_Zahl As Double) As String
+            Return Format2Dezimal(CDec(p_Zahl))
+        End Function
+
+        ''' <summary>
+        ''' Ein Messwert (Spannung, Strom) für den Ausdruck: mit zwei Nachkommastellen wie Format2Dezimal.
+        ''' </summary>
+        Public Shared Function formatiere(ByVal p_Wert As Object) As String
+            Return Format2Dezimal(CDec(p_Wert))
+        End Function
+
     End Class
 
 End Namespace

@@ -96,6 +96,30 @@ Namespace Galnelio.PVscout
     End Function
 
     ''' <summary>
+    ''' Zwischenüberschrift in der Schrift p_font (sonst wie doPrintHeadlineSub); gibt die verbrauchte Höhe zurück.
+    ''' </summary>
+    Public Function doPrintHeadlineSub(ByVal p_auchDrucken As Boolean, ByVal p_printingArea As RectangleF, ByVal p_HeadlineText As String, ByVal p_font As Font) As Single
+      Dim hoehe As Single
+      If p_font Is Nothing Then Return doPrintHeadlineSub(p_auchDrucken, p_printingArea, p_HeadlineText)
+      If String.IsNullOrEmpty(p_HeadlineText) Then Return 0
+      hoehe = MeasureString(p_HeadlineText, p_font, p_printingArea.Width).Height
+      If p_auchDrucken Then
+        doPrintText(p_HeadlineText, p_font, New RectangleF(p_printingArea.Left, p_printingArea.Top, p_printingArea.Width, hoehe), Alignment.LinksOben)
+      End If
+      Return hoehe + 2
+    End Function
+
+    ''' <summary>Der Bereich unter einem gedruckten Teil, wie transformRectangleF.</summary>
+    Public Function verschiebeBereich(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+      Return transformRectangleF(p_rect, p_dx, p_dy)
+    End Function
+
+    ''' <summary>Der Bereich unter einem gedruckten Teil, wie transformRectangleF.</summary>
+    Public Function moveArea(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
+      Return transformRectangleF(p_rect, p_dx, p_dy)
+    End Function
+
+    ''' <summary>
     ''' Maßpfeil von p_pt1 nach p_pt2 mit je einer gefüllten Spitze (Breite p_spitzeBreite, Länge
     ''' p_spitzeLaenge) an beiden Enden, die in die angegebene Richtung zeigt.
     ''' </summary>

@@ -32,5 +32,13 @@ Partial Public Class PrintRangeAuslegung
         Me.zeichneVerkabelungStreckeBezeichnung(p_width, p_StreckenBezeichnung)
     End Sub
 
+    ''' <summary>
+    ''' Der Bereich unter einem gedruckten Teil: um p_x/p_y verschoben und um ebenso viel kleiner, wie
+    ''' transformRectangleF.
+    ''' </summary>
+    Private Function moveRectangle(ByVal p_rect As RectangleF, ByVal p_x As Single, ByVal p_y As Single) As RectangleF
+        Return Me.transformRectangleF(p_rect, p_x, p_y)
+    End Function
+
 End Class
 End Namespace

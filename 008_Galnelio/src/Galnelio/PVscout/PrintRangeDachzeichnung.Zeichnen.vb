@@ -22,6 +22,11 @@ Partial Public Class PrintRangeDachzeichnung
         End Using
     End Sub
 
+    ''' <summary>Verschiebt den Umriss eines Objekts in Druckkoordinaten, wie drucke_Dachzeichnung_convertPts.</summary>
+    Private Sub verschiebePfad(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As Drawing2D.GraphicsPath)
+        drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_path)
+    End Sub
+
     ''' <summary>Ein Teil der Zeichnung in Druckkoordinaten (die Grundform der Überladungen, die es danach füllen und umranden).</summary>
     Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_pathObjekt As Drawing2D.GraphicsPath)
         drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_pathObjekt)
