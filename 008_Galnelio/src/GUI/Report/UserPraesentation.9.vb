@@ -130,8 +130,8 @@ Partial Public Class UserPraesentation
     End Sub
 
     Private Sub comboDatum_SelectedTextKeyChanged(ByVal p_sender As Object, ByVal p_TextKey As String)
-        ' The text key is passed on unchanged, with this control as the sender.
-        RaiseEvent eventDatumsTypFuerAusdruckeChanged(Me, p_TextKey)
+        ' The text key is passed on as its date type, with this control as the sender.
+        RaiseEvent eventDatumsTypFuerAusdruckeChanged(Me, Galnelio.Typ.ArtenVonDatum.getByTextKey(p_TextKey))
     End Sub
 
 #End Region

@@ -87,5 +87,40 @@ Namespace GUI.Report
             Me.aktualisiereAuswahl()
         End Sub
 
+        ''' <summary>Das Hauptfenster, in dem die Seite steht (ModPVscout.g_dlgMain).</summary>
+        Private ReadOnly Property g_MainFrame As FrmMain
+            Get
+                Return ModPVscout.g_dlgMain
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die Preisliste hängt an der Stückliste: sie ist nur wählbar, wenn sie verborgen ist oder die
+        ''' Stückliste gewählt ist, sonst gesperrt und abgewählt (wie setAktiv es beim Öffnen setzt).
+        ''' </summary>
+        Private Sub cbStueckliste_CheckedChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
+            If Not cbPreisliste.Visible OrElse cbStueckliste.Checked Then
+                cbPreisliste.Enabled = True
+            Else
+                cbPreisliste.Enabled = False
+                cbPreisliste.Checked = False
+            End If
+        End Sub
+
+        ''' <summary>Frischt die Anzeige der Auswahl nach, wie aktualisiereAuswahl.</summary>
+        Private Sub aktualisiereDruckauswahl()
+            Me.aktualisiereAuswahl()
+        End Sub
+
+        ''' <summary>Zählt die gewählten Seiten neu (Anzeige der Auswahl und Druckknöpfe), wie setButtonsDruckMoeglich.</summary>
+        Private Sub aktualisiereSeitenanzahl()
+            Me.setButtonsDruckMoeglich()
+        End Sub
+
+        ''' <summary>Nach einer geänderten Auswahl wird neu gezählt.</summary>
+        Private Sub DruckAuswahlChanged()
+            Me.aktualisiereSeitenanzahl()
+        End Sub
+
     End Class
 End Namespace
