@@ -24,7 +24,7 @@ Partial Public Class PrintRangeACPlan
         ' The footer sits flush with the bottom edge of the region and is exactly one measured
         ' text line high.
         rektangel = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, stringhoehe)
-        PrintEngine.doPrintText(text, Me.m_fontArial6Regular, rektangel, Alignment.Left)
+        PrintEngine.doPrintText(text, Me.m_fontArial6Regular, rektangel, Galnelio.Druck.PrintEngine.Alignment.Left)
         ' The returned rectangle starts at the top of the footer text, and its height is the old
         ' height minus the footer height.
         Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, p_rect.Height - stringhoehe)

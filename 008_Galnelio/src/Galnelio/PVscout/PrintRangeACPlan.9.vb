@@ -283,7 +283,7 @@ Partial Public Class PrintRangeACPlan
                 Call Me.PrintEngine.doPrintText("N" & CStr(m_AktuelleKlemmennummer), shr_font, _
                         New Rectangle(CInt(lx_mittelpunkt_x - p_durchmesserpunkte / 5 - lx_breite_Text_L1_obere_Text), _
                                       CInt(lx_oberer_rand + lx_seitenlaenge_sicherungsfeld / 2 + lx_sicherungsgroesse - lx_hoehe_Text_L1_obere_Reihe), _
-                                      CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Alignment.topRight)
+                                      CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Galnelio.Druck.PrintEngine.Alignment.topRight)
 
                 Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
                         lx_oberer_rand + lx_seitenlaenge_sicherungsfeld / 2 + lx_sicherungsgroesse, p_durchmesserpunkte, p_durchmesserpunkte)
@@ -293,7 +293,7 @@ Partial Public Class PrintRangeACPlan
                 Call Me.PrintEngine.doPrintText("L" & CStr(m_AktuelleKlemmennummer), shr_font, _
                         New Rectangle(CInt(lx_mittelpunkt_x - p_durchmesserpunkte / 5 - lx_breite_Text_L1_obere_Text), _
                                       CInt(lx_oberer_rand - lx_seitenlaenge_sicherungsfeld / 2 - lx_sicherungsgroesse - lx_hoehe_Text_L1_obere_Reihe), _
-                                      CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Alignment.topRight)
+                                      CInt(lx_breite_Text_L1_obere_Text), CInt(lx_hoehe_Text_L1_obere_Reihe)), Galnelio.Druck.PrintEngine.Alignment.topRight)
 
                 Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
                         lx_oberer_rand - lx_seitenlaenge_sicherungsfeld / 2 - lx_sicherungsgroesse, p_durchmesserpunkte, p_durchmesserpunkte)
@@ -382,7 +382,7 @@ Partial Public Class PrintRangeACPlan
 
                 ' The text's right edge sits at the inverter x, vertically centred on p_y_pos_wr
                 ' and truncated to an integer, in a fixed 50×10 box.
-                Call Me.PrintEngine.doPrintText(lx_Sicherungsgroesse, p_font, New RectangleF(p_x_pos_wr - lx_breite_text_L1_obere_Text, CInt(p_y_pos_wr - lx_htext_untere_Reihe / 2), 50, 10), Alignment.bottomLeft)
+                Call Me.PrintEngine.doPrintText(lx_Sicherungsgroesse, p_font, New RectangleF(p_x_pos_wr - lx_breite_text_L1_obere_Text, CInt(p_y_pos_wr - lx_htext_untere_Reihe / 2), 50, 10), Galnelio.Druck.PrintEngine.Alignment.bottomLeft)
             End If
 
         End If

@@ -40,5 +40,56 @@ Partial Public Class PrintRangeAuslegung
         Return Me.transformRectangleF(p_rect, p_x, p_y)
     End Function
 
+    ''' <summary>
+    ''' Unter einer Überschrift der Höhe p_y eine Trennlinie über die Breite des Bereichs (dünn, wie
+    ''' druckeAuslegungRahmen), dann der Bereich darunter, wie transformRectangleF.
+    ''' </summary>
+    Private Function TrennLinieBuilder(ByVal p_rect As RectangleF, ByVal p_x As Single, ByVal p_y As Single) As RectangleF
+        PrintEngine.doPrintLine(New Pen(Color.Black, 0.1F), p_rect.Left, p_rect.Top + p_y, p_rect.Right, p_rect.Top + p_y)
+        Return Me.transformRectangleF(p_rect, p_x, p_y)
+    End Function
+
+    ''' <summary>Die Breite eines Teils des Schaltbilds in mm, wie berechneBreite_mm.</summary>
+    Private Function berechneBreite(ByVal p_anteil As Single) As Single
+        Return Me.berechneBreite_mm(p_anteil)
+    End Function
+
+    ''' <summary>Die Breite eines Teils des Schaltbilds in mm, wie berechneBreite_mm.</summary>
+    Private Function berechneSchaltbildBreite(ByVal p_anteil As Single) As Single
+        Return Me.berechneBreite_mm(p_anteil)
+    End Function
+
+    ''' <summary>Die Anzahl der parallelen Stränge an den Strich einer Kabelstrecke, wie zeichneVerkablungsAnzahlStraenge.</summary>
+    Private Sub druckeAnzahlStraenge(ByVal p_width As Single, ByVal p_anzahlStraenge As Integer)
+        Me.zeichneVerkablungsAnzahlStraenge(p_width, p_anzahlStraenge)
+    End Sub
+
+    ''' <summary>Die Bezeichnung einer Kabelstrecke unter ihren Strich, wie zeichneVerkabelungStreckeBezeichnung.</summary>
+    Private Sub druckeKabelstrecke(ByVal p_width As Single, ByVal p_StreckenBezeichnung As String)
+        Me.zeichneVerkabelungStreckeBezeichnung(p_width, p_StreckenBezeichnung)
+    End Sub
+
+    ''' <summary>Der Rahmen eines Schaltbilds, wie druckeAuslegungRahmen.</summary>
+    Private Sub initialisiereDruckbereich(ByVal p_printingArea As RectangleF)
+        Me.druckeAuslegungRahmen(p_printingArea)
+    End Sub
+
+    ''' <summary>Der Rahmen eines Schaltbilds, wie druckeAuslegungRahmen.</summary>
+    Private Sub initialisiereSchaltbild(ByVal p_printingArea As RectangleF)
+        Me.druckeAuslegungRahmen(p_printingArea)
+    End Sub
+
+    ''' <summary>Die Druckmaschine, die diesen Bereich druckt.</summary>
+    Private ReadOnly Property m_engine As PrintEngine
+        Get
+            Return Me.PrintEngine
+        End Get
+    End Property
+
+    ''' <summary>Schreibt einen Text in ein Rechteck des Bereichs, wie doPrintText der Druckmaschine.</summary>
+    Private Sub DrucktextAnPrintRange(ByVal p_engine As Galnelio.Druck.PrintEngine, ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_alignment As Galnelio.Druck.PrintEngine.Alignment)
+        p_engine.doPrintText(p_text, p_font, p_rect, p_alignment)
+    End Sub
+
 End Class
 End Namespace

@@ -45,6 +45,17 @@ Namespace Galnelio.PVscout
             Next
         End Sub
 
+        ''' <summary>
+        ''' Auslassungspunkte zwischen zwei gleichen Teilen des Plans (die weiteren sind nicht gezeichnet):
+        ''' drei Punkte senkrecht um p_x/p_y, über die Höhe p_hoehe verteilt.
+        ''' </summary>
+        Private Sub ZeichneAuslassungspunkte(ByVal p_hoehe As Single, ByVal p_x As Single, ByVal p_y As Single)
+            Dim durchmesser As Single = p_hoehe / 10
+            For Each versatz As Single In New Single() {-p_hoehe / 4, 0, p_hoehe / 4}
+                PrintEngine.doPrintEllipse(Brushes.Black, p_x - durchmesser / 2, p_y + versatz - durchmesser / 2, durchmesser, durchmesser)
+            Next
+        End Sub
+
     End Class
 
 End Namespace
