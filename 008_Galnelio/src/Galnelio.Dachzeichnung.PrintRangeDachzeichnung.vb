@@ -86,14 +86,14 @@ Partial Public Class PrintRangeDachzeichnung
             objSchriftart = New Font(FontTexteStruktur.GetFontAriel.Name, 1.0F * p_faktor, FontStyle.Regular)
             objSz = New SizeF
 
-            If pvmodul.Ballastgewichte IsNot Nothing Then
+            If pvmodul.Ballastierung IsNot Nothing Then
 
                 ' Double.MinValue marks a side without a weight. Only when all four sides carry it
                 ' does the single middle value below apply instead.
-                If pvmodul.Ballastgewichte.GewichtLinks <> Double.MinValue OrElse pvmodul.Ballastgewichte.GewichtOben <> Double.MinValue OrElse pvmodul.Ballastgewichte.GewichtRechts <> Double.MinValue OrElse pvmodul.Ballastgewichte.GewichtUnten <> Double.MinValue Then
+                If pvmodul.Ballastierung.Ballast_Verteilt_Links_kg <> Double.MinValue OrElse pvmodul.Ballastierung.Ballast_Verteilt_Oben_kg <> Double.MinValue OrElse pvmodul.Ballastierung.Ballast_Verteilt_Rechts_kg <> Double.MinValue OrElse pvmodul.Ballastierung.Ballast_Verteilt_Unten_kg <> Double.MinValue Then
                     ptfModulText = New PointF
 
-                    szModulText = Me.Graphics.MeasureString(pvmodul.Ballastgewichte.Beschriftung, objSchriftart)
+                    szModulText = Me.Graphics.MeasureString(pvmodul.Ballastierung.Beschriftung, objSchriftart)
                     szModulText = New SizeF(szModulText.Width / p_faktor, szModulText.Height / p_faktor)
                     Dim anzahl As Integer = 1
 
@@ -101,11 +101,11 @@ Partial Public Class PrintRangeDachzeichnung
                     ptfModulTextVersetzt = New PointF(CSng(CDbl(xMin_m) + (CSng(modulbreite_m) - szModulText.Width) * 0.5), CSng(CDbl(yMin_m) + (CDbl(modulhoehe_m) - szModulText.Height * 0.5)))
                     ptfModulTextMitte = New PointF(CSng(CDbl(xMin_m) + (CSng(modulbreite_m) - szModulText.Width) * 0.5), CSng(CDbl(yMin_m) + (CSng(modulhoehe_m) - szModulText.Height) * 0.5))
 
-                    If pvmodul.Ballastgewichte.GewichtOben <> Double.MinValue AndAlso pvmodul.Ballastgewichte.GewichtUnten = Double.MinValue Then
+                    If pvmodul.Ballastierung.Ballast_Verteilt_Oben_kg <> Double.MinValue AndAlso pvmodul.Ballastierung.Ballast_Verteilt_Unten_kg = Double.MinValue Then
                         ptfModulText = ptfModulTextUnten
-                    ElseIf pvmodul.Ballastgewichte.GewichtOben = Double.MinValue AndAlso pvmodul.Ballastgewichte.GewichtUnten <> Double.MinValue Then
+                    ElseIf pvmodul.Ballastierung.Ballast_Verteilt_Oben_kg = Double.MinValue AndAlso pvmodul.Ballastierung.Ballast_Verteilt_Unten_kg <> Double.MinValue Then
                         ptfModulText = ptfModulTextVersetzt
-                    ElseIf pvmodul.Ballastgewichte.GewichtLinks = Double.MinValue AndAlso pvmodul.Ballastgewichte.GewichtRechts = Double.MinValue Then
+                    ElseIf pvmodul.Ballastierung.Ballast_Verteilt_Links_kg = Double.MinValue AndAlso pvmodul.Ballastierung.Ballast_Verteilt_Rechts_kg = Double.MinValue Then
                         ptfModulText = ptfModulTextMitte
                     Else
                         ptfModulText = ptfModulTextVersetzt
@@ -113,8 +113,8 @@ Partial Public Class PrintRangeDachzeichnung
 
                     ' The test "> 0" also skips zero and negative weights, not just the
                     ' Double.MinValue marker, so a side may pass the check above yet get no label.
-                    If pvmodul.Ballastgewichte.GewichtUnten > 0 Then
-                        dblGewicht = pvmodul.Ballastgewichte.GewichtUnten
+                    If pvmodul.Ballastierung.Ballast_Verteilt_Unten_kg > 0 Then
+                        dblGewicht = pvmodul.Ballastierung.Ballast_Verteilt_Unten_kg
                         strTextUnten = dblGewicht.ToString()
                         objSz = Me.Graphics.MeasureString(strTextUnten, objSchriftart)
                         ' Lower and upper labels are widened by 1%; left, right and middle labels
@@ -130,8 +130,8 @@ Partial Public Class PrintRangeDachzeichnung
                         arrTypen.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.BallastGewichtModul)
                     End If
 
-                    If pvmodul.Ballastgewichte.GewichtOben > 0 Then
-                        dblGewicht = pvmodul.Ballastgewichte.GewichtOben
+                    If pvmodul.Ballastierung.Ballast_Verteilt_Oben_kg > 0 Then
+                        dblGewicht = pvmodul.Ballastierung.Ballast_Verteilt_Oben_kg
                         strTextOben = dblGewicht.ToString()
                         objSz = Me.Graphics.MeasureString(strTextOben, objSchriftart)
                         objSz = New SizeF(CSng(objSz.Width * 1.01 / p_faktor), objSz.Height / p_faktor)
@@ -145,8 +145,8 @@ Partial Public Class PrintRangeDachzeichnung
                         End If
                     End If
 
-                    If pvmodul.Ballastgewichte.GewichtLinks > 0 Then
-                        dblGewicht = pvmodul.Ballastgewichte.GewichtLinks
+                    If pvmodul.Ballastierung.Ballast_Verteilt_Links_kg > 0 Then
+                        dblGewicht = pvmodul.Ballastierung.Ballast_Verteilt_Links_kg
                         strTextLinks = dblGewicht.ToString()
                         objSz = Me.Graphics.MeasureString(strTextLinks, objSchriftart)
                         objSz = New SizeF(objSz.Width / p_faktor, objSz.Height / p_faktor)
@@ -160,8 +160,8 @@ Partial Public Class PrintRangeDachzeichnung
                         End If
                     End If
 
-                    If pvmodul.Ballastgewichte.GewichtRechts > 0 Then
-                        dblGewicht = pvmodul.Ballastgewichte.GewichtRechts
+                    If pvmodul.Ballastierung.Ballast_Verteilt_Rechts_kg > 0 Then
+                        dblGewicht = pvmodul.Ballastierung.Ballast_Verteilt_Rechts_kg
                         strTextRechts = dblGewicht.ToString()
                         objSz = Me.Graphics.MeasureString(strTextRechts, objSchriftart)
                         objSz = New SizeF(objSz.Width / p_faktor, objSz.Height / p_faktor)
@@ -176,10 +176,10 @@ Partial Public Class PrintRangeDachzeichnung
 
                 Else
 
-                    If pvmodul.Ballastgewichte.GewichtMitte > 0 Then
+                    If pvmodul.Ballastierung.Ballast_kg > 0 Then
                         ' Only the middle value is rounded to one decimal; side values print
                         ' unrounded. ToString follows the current culture's decimal separator.
-                        dblGewicht = Math.Round(pvmodul.Ballastgewichte.GewichtMitte, 1)
+                        dblGewicht = Math.Round(pvmodul.Ballastierung.Ballast_kg, 1)
                         strTextMitte = dblGewicht.ToString()
                         objSz = Me.Graphics.MeasureString(strTextMitte, objSchriftart)
                         objSz = New SizeF(objSz.Width / p_faktor, objSz.Height / p_faktor)
@@ -193,7 +193,7 @@ Partial Public Class PrintRangeDachzeichnung
                         End If
                     End If
 
-                    szBeschriftung = Me.Graphics.MeasureString(pvmodul.Ballastgewichte.Beschriftung, objSchriftart)
+                    szBeschriftung = Me.Graphics.MeasureString(pvmodul.Ballastierung.Beschriftung, objSchriftart)
                     szBeschriftung = New SizeF(szBeschriftung.Width / p_faktor, szBeschriftung.Height / p_faktor)
                     ptfBeschriftung = New PointF(CSng(CDbl(xMin_m) + (CSng(modulbreite_m) - szBeschriftung.Width) * 0.5), CSng(yMax_m) + (CSng(modulhoehe_m) - szBeschriftung.Height))
                     objPathBeschriftung.AddRectangle(New RectangleF(ptfBeschriftung, szBeschriftung))

@@ -13,7 +13,7 @@ Partial Public Class PrintRangeDachzeichnung
 	''' module. It then passes them all to drucke_Dachzeichnung_Items_Spezial in a single call,
 	''' printed in black with m_penSchieneRand and without dimensioning.
 	''' </summary>
-	Private Sub drucke_Dachzeichnung_BallastGewicht(p_ursprung As PointF, p_arrDachpunkte As PointF(), p_faktor As Single, p_ddz As PVscout.Dachzeichnung.DatenDachzeichnung)
+	Private Sub drucke_Dachzeichnung_BallastGewicht(p_ursprung As PointF, p_arrDachpunkte As PointF(), p_faktor As Single, p_ddz As Global.PVscout.Dachzeichnung.DatenDachzeichnung)
 		Dim pathDatenDachzeichnung As List(Of System.Drawing.Drawing2D.GraphicsPath) = Nothing
 		Dim stageDatenDachzeichnung As List(Of System.String) = Nothing
 		Dim listTypeDatenDachzeichnung As List(Of Galnelio.Dachzeichnung.enumDisturbObjektType) = Nothing
@@ -109,14 +109,14 @@ Partial Public Class PrintRangeDachzeichnung
 			fontBeschriftung = New Font("", 1.0F * p_faktor, FontStyle.Regular)
 			sizeBeschriftung = New SizeF()
 
-			If dz.Ballast IsNot Nothing Then
+			If dz.Ballastierung IsNot Nothing Then
 				' Double.MinValue marks an edge with no weight. If any of the four edges has a
 				' value, the edge layout is used; otherwise only the centre value Mitte is
 				' printed.
-				If dz.Ballast.Links <> Double.MinValue OrElse dz.Ballast.Oben <> Double.MinValue OrElse dz.Ballast.Rechts <> Double.MinValue OrElse dz.Ballast.Unten <> Double.MinValue Then
+				If dz.Ballastierung.Ballast_Verteilt_Links_kg <> Double.MinValue OrElse dz.Ballastierung.Ballast_Verteilt_Oben_kg <> Double.MinValue OrElse dz.Ballastierung.Ballast_Verteilt_Rechts_kg <> Double.MinValue OrElse dz.Ballastierung.Ballast_Verteilt_Unten_kg <> Double.MinValue Then
 					ptUrsprungModulbeschriftung = New PointF()
 
-					sizeModulbeschriftung = Me.Graphics.MeasureString(dz.Ballast.Bezeichnung, fontBeschriftung)
+					sizeModulbeschriftung = Me.Graphics.MeasureString(dz.Ballastierung.Beschriftung, fontBeschriftung)
 					sizeModulbeschriftung = New SizeF(sizeModulbeschriftung.Width / p_faktor, sizeModulbeschriftung.Height / p_faktor)
 
 					' Horizontal centring: with a left edge of 1, a module width of 1.7 and a text
@@ -128,11 +128,11 @@ Partial Public Class PrintRangeDachzeichnung
 					' Where the name label goes. If only Oben is set, it goes at the bottom edge.
 					' If only Unten is set, it goes at ptModulOben. If neither Links nor Rechts is
 					' set, it is centred. In every other case it goes at ptModulOben.
-					If dz.Ballast.Oben <> Double.MinValue AndAlso dz.Ballast.Unten = Double.MinValue Then
+					If dz.Ballastierung.Ballast_Verteilt_Oben_kg <> Double.MinValue AndAlso dz.Ballastierung.Ballast_Verteilt_Unten_kg = Double.MinValue Then
 						ptUrsprungModulbeschriftung = ptModulUnten
-					ElseIf dz.Ballast.Oben = Double.MinValue AndAlso dz.Ballast.Unten <> Double.MinValue Then
+					ElseIf dz.Ballastierung.Ballast_Verteilt_Oben_kg = Double.MinValue AndAlso dz.Ballastierung.Ballast_Verteilt_Unten_kg <> Double.MinValue Then
 						ptUrsprungModulbeschriftung = ptModulOben
-					ElseIf dz.Ballast.Links = Double.MinValue AndAlso dz.Ballast.Rechts = Double.MinValue Then
+					ElseIf dz.Ballastierung.Ballast_Verteilt_Links_kg = Double.MinValue AndAlso dz.Ballastierung.Ballast_Verteilt_Rechts_kg = Double.MinValue Then
 						ptUrsprungModulbeschriftung = ptModulzentrum
 					Else
 						ptUrsprungModulbeschriftung = ptModulOben
@@ -142,13 +142,13 @@ Partial Public Class PrintRangeDachzeichnung
 						' The label box is cut to 90% of the measured height.
 						pathModulBeschriftung_Summe.AddRectangle(New RectangleF(ptUrsprungModulbeschriftung.X, ptUrsprungModulbeschriftung.Y, sizeModulbeschriftung.Width, CSng(sizeModulbeschriftung.Height * 0.9)))
 						pathDatenDachzeichnung.Add(pathModulBeschriftung_Summe)
-						stageDatenDachzeichnung.Add(dz.Ballast.Bezeichnung)
+						stageDatenDachzeichnung.Add(dz.Ballastierung.Beschriftung)
 						listTypeDatenDachzeichnung.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Beschriftung)
 					End If
 
 					' A test of "> 0" skips both the Double.MinValue marker and a weight of 0.
-					If dz.Ballast.Unten > 0 Then
-						strBallastGewichtUnten = dz.Ballast.Unten.ToString()
+					If dz.Ballastierung.Ballast_Verteilt_Unten_kg > 0 Then
+						strBallastGewichtUnten = dz.Ballastierung.Ballast_Verteilt_Unten_kg.ToString()
 						sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewichtUnten, fontBeschriftung)
 						sizeBeschriftung = New SizeF(CSng(sizeBeschriftung.Width * 1.01 / p_faktor), sizeBeschriftung.Height / p_faktor)
 						pathModulBeschriftung_Unten.AddRectangle(New RectangleF(New PointF(CSng(dMinimumModuleMitY_X + (dModulBreite - sizeBeschriftung.Width) * 0.5), CSng(dMinimumModuleMitY_Y)), sizeBeschriftung))
@@ -157,8 +157,8 @@ Partial Public Class PrintRangeDachzeichnung
 						listTypeDatenDachzeichnung.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Beschriftung)
 					End If
 
-					If dz.Ballast.Oben > 0 Then
-						strBallastGewichtOben = dz.Ballast.Oben.ToString()
+					If dz.Ballastierung.Ballast_Verteilt_Oben_kg > 0 Then
+						strBallastGewichtOben = dz.Ballastierung.Ballast_Verteilt_Oben_kg.ToString()
 						sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewichtOben, fontBeschriftung)
 						sizeBeschriftung = New SizeF(CSng(sizeBeschriftung.Width * 1.01 / p_faktor), sizeBeschriftung.Height / p_faktor)
 						' The box ends at the maximum Y of the outline, so the text sits inside
@@ -171,8 +171,8 @@ Partial Public Class PrintRangeDachzeichnung
 						End If
 					End If
 
-					If dz.Ballast.Links > 0 Then
-						strBallastGewichtLinks = dz.Ballast.Links.ToString()
+					If dz.Ballastierung.Ballast_Verteilt_Links_kg > 0 Then
+						strBallastGewichtLinks = dz.Ballastierung.Ballast_Verteilt_Links_kg.ToString()
 						sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewichtLinks, fontBeschriftung)
 						sizeBeschriftung = New SizeF(sizeBeschriftung.Width / p_faktor, sizeBeschriftung.Height / p_faktor)
 						' The box is centred on the left edge of the outline, so half of it lies
@@ -185,8 +185,8 @@ Partial Public Class PrintRangeDachzeichnung
 						End If
 					End If
 
-					If dz.Ballast.Rechts > 0 Then
-						strBallastGewichtRechts = dz.Ballast.Rechts.ToString()
+					If dz.Ballastierung.Ballast_Verteilt_Rechts_kg > 0 Then
+						strBallastGewichtRechts = dz.Ballastierung.Ballast_Verteilt_Rechts_kg.ToString()
 						sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewichtRechts, fontBeschriftung)
 						sizeBeschriftung = New SizeF(sizeBeschriftung.Width / p_faktor, sizeBeschriftung.Height / p_faktor)
 						' Like Links, but the box is centred on the right edge.
@@ -198,9 +198,9 @@ Partial Public Class PrintRangeDachzeichnung
 						End If
 					End If
 				Else
-					If TypeOf p_ddz.Gestellsystem Is Zenlalio.BasisGestellZenlalio Then
-						If dz.Ballast.Mitte > 0 Then
-							strBallastGewicht = dz.Ballast.Mitte.ToString()
+					If TypeOf p_ddz.Gestellsystem Is Global.PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
+						If dz.Ballastierung.Ballast_kg > 0 Then
+							strBallastGewicht = dz.Ballastierung.Ballast_kg.ToString()
 							sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewicht, fontBeschriftung)
 							sizeBeschriftung = New SizeF(sizeBeschriftung.Width / p_faktor, sizeBeschriftung.Height / p_faktor)
 							ptUrsprungBallastGewicht = New PointF(CSng(dMinimumModuleMitY_X + (dModulBreite - sizeBeschriftung.Width) * 0.5), CSng(dMinimumModuleMitY_Y + (dModulHoehe - sizeBeschriftung.Height) * 0.5))
@@ -211,7 +211,7 @@ Partial Public Class PrintRangeDachzeichnung
 								listTypeDatenDachzeichnung.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Beschriftung)
 							End If
 
-							sizeBezeichnungOben = Me.Graphics.MeasureString(dz.Ballast.Bezeichnung, fontBeschriftung)
+							sizeBezeichnungOben = Me.Graphics.MeasureString(dz.Ballastierung.Beschriftung, fontBeschriftung)
 							sizeBezeichnungOben = New SizeF(sizeBezeichnungOben.Width / p_faktor, sizeBezeichnungOben.Height / p_faktor)
 							' The name is placed 1.25 label heights lower in Y than the weight
 							' box, leaving a quarter of a label height between them. With Zenlalio
@@ -220,13 +220,13 @@ Partial Public Class PrintRangeDachzeichnung
 							pathModulBeschriftung_Summe.AddRectangle(New RectangleF(ptUrsprungBezeichnungOben, sizeBezeichnungOben))
 							If sizeBezeichnungOben.Height > 0 AndAlso sizeBezeichnungOben.Width > 0 Then
 								pathDatenDachzeichnung.Add(pathModulBeschriftung_Summe)
-								stageDatenDachzeichnung.Add(dz.Ballast.Bezeichnung)
+								stageDatenDachzeichnung.Add(dz.Ballastierung.Beschriftung)
 								listTypeDatenDachzeichnung.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Beschriftung)
 							End If
 						End If
 					Else
-						If dz.Ballast.Mitte > 0 Then
-							strBallastGewichtMitte = dz.Ballast.Mitte.ToString()
+						If dz.Ballastierung.Ballast_kg > 0 Then
+							strBallastGewichtMitte = dz.Ballastierung.Ballast_kg.ToString()
 							sizeBeschriftung = Me.Graphics.MeasureString(strBallastGewichtMitte, fontBeschriftung)
 							sizeBeschriftung = New SizeF(sizeBeschriftung.Width / p_faktor, sizeBeschriftung.Height / p_faktor)
 							pathModulBeschriftung_Oben.AddRectangle(New RectangleF(New PointF(CSng(dMinimumModuleMitY_X + (dModulBreite - sizeBeschriftung.Width) * 0.5), CSng(dMinimumModuleMitY_Y + (dModulHoehe - sizeBeschriftung.Height) * 0.5)), sizeBeschriftung))
@@ -237,7 +237,7 @@ Partial Public Class PrintRangeDachzeichnung
 							End If
 						End If
 
-						sizeBezeichnung = Me.Graphics.MeasureString(dz.Ballast.Bezeichnung, fontBeschriftung)
+						sizeBezeichnung = Me.Graphics.MeasureString(dz.Ballastierung.Beschriftung, fontBeschriftung)
 						sizeBezeichnung = New SizeF(sizeBezeichnung.Width / p_faktor, sizeBezeichnung.Height / p_faktor)
 						' For other frame systems, the name is printed even when there is no Mitte
 						' value. Its Y is counted from the maximum Y. With Y from 2 to 3 and a
@@ -247,7 +247,7 @@ Partial Public Class PrintRangeDachzeichnung
 						pathModulBeschriftung_Summe.AddRectangle(New RectangleF(ptUrsprungBezeichnung, sizeBezeichnung))
 						If sizeBezeichnung.Height > 0 AndAlso sizeBezeichnung.Width > 0 Then
 							pathDatenDachzeichnung.Add(pathModulBeschriftung_Summe)
-							stageDatenDachzeichnung.Add(dz.Ballast.Bezeichnung)
+							stageDatenDachzeichnung.Add(dz.Ballastierung.Beschriftung)
 							listTypeDatenDachzeichnung.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Beschriftung)
 						End If
 					End If
