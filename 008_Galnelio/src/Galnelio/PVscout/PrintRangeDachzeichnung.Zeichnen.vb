@@ -22,6 +22,13 @@ Partial Public Class PrintRangeDachzeichnung
         End Using
     End Sub
 
+    ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
+    Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
+        Dim winkel As Double = p_winkel Mod 360
+        If winkel < 0 Then winkel += 360
+        Return winkel
+    End Function
+
     ''' <summary>Verschiebt den Umriss eines Objekts in Druckkoordinaten, wie drucke_Dachzeichnung_convertPts.</summary>
     Private Sub verschiebePfad(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As Drawing2D.GraphicsPath)
         drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_path)

@@ -1,0 +1,20 @@
+Namespace Galnelio.PVscout
+    Partial Public Class PrintRangeZusammenfassung
+
+        ''' <summary>
+        ''' Die Farbe der Warnhinweise der Auslastung: rot, wie die Hinweise im Ausdruck der Auslegung.
+        ''' </summary>
+        Private Function getWarnfarbe() As Color
+            Return Color.Red
+        End Function
+
+        ''' <summary>
+        ''' Das Muster des Pinsels der Warnhinweise; beide Farben des Pinsels sind die Warnfarbe, der Text
+        ''' erscheint daher in ihr voll.
+        ''' </summary>
+        Private Function getSchraffur() As Drawing2D.HatchStyle
+            Return Drawing2D.HatchStyle.Percent50
+        End Function
+
+    End Class
+End Namespace
