@@ -91,5 +91,24 @@ Partial Public Class PrintRangeAuslegung
         p_engine.doPrintText(p_text, p_font, p_rect, p_alignment)
     End Sub
 
+    ''' <summary>
+    ''' Das Schaltbild einer Verschaltung im Block der Auslegung: der Block der berechneten Verschaltung,
+    ''' die der Auslegungssatz hält (zeichneVerschaltungsBlock wählt die Zeichnung nach ihren Teilen).
+    ''' </summary>
+    Private Sub drawSchaltbild(ByVal p_printingArea As RectangleF, ByVal p_verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_verkabelungZeichnenDrucken As Boolean)
+        If p_verschaltung Is Nothing OrElse p_verschaltung.BerechneteVerschaltung Is Nothing Then Return
+        Me.zeichneVerschaltungsBlock(p_printingArea, p_verschaltung.BerechneteVerschaltung, p_verkabelungZeichnenDrucken)
+    End Sub
+
+    ''' <summary>Wechselrichter mit Generator, wie zeichneWrMitGenerator.</summary>
+    Private Sub zeichneWrGenerator(ByVal p_printingArea As RectangleF, ByVal p_verschaltung As Verschaltung, ByVal p_verkabelungZeichnenDrucken As Boolean)
+        Me.zeichneWrMitGenerator(p_printingArea, p_verschaltung, p_verkabelungZeichnenDrucken)
+    End Sub
+
+    ''' <summary>Wechselrichter mit Generator und DC-Freischalter, wie zeichneWrMitGeneratorUndDCF.</summary>
+    Private Sub zeichneWrGeneratorMitFreischalter(ByVal p_printingArea As RectangleF, ByVal p_verschaltung As Verschaltung, ByVal p_verkabelungZeichnenDrucken As Boolean)
+        Me.zeichneWrMitGeneratorUndDCF(p_printingArea, p_verschaltung, p_verkabelungZeichnenDrucken)
+    End Sub
+
 End Class
 End Namespace
