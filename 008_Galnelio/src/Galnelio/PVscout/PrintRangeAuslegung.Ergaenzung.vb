@@ -110,5 +110,29 @@ Partial Public Class PrintRangeAuslegung
         Me.zeichneWrMitGeneratorUndDCF(p_printingArea, p_verschaltung, p_verkabelungZeichnenDrucken)
     End Sub
 
+    ''' <summary>Die Zeichenfläche der aktuellen Seite.</summary>
+    Private ReadOnly Property g As Graphics
+        Get
+            Return Me.PrintEngine.Graphics
+        End Get
+    End Property
+
+    ''' <summary>Ob ein Teil der Verschaltung gesetzt ist.</summary>
+    Private Function istBelegt(ByVal p_teil As Object) As Boolean
+        Return p_teil IsNot Nothing
+    End Function
+
+    ''' <summary>Ob eine Liste von Teilen der Verschaltung gesetzt ist und Einträge hat.</summary>
+    Private Function hatEintraege(ByVal p_liste As Object) As Boolean
+        If p_liste Is Nothing Then Return False
+        If TypeOf p_liste Is System.Collections.ICollection Then
+            Return DirectCast(p_liste, System.Collections.ICollection).Count > 0
+        End If
+        If TypeOf p_liste Is System.Collections.IEnumerable Then
+            Return DirectCast(p_liste, System.Collections.IEnumerable).GetEnumerator().MoveNext()
+        End If
+        Return True
+    End Function
+
 End Class
 End Namespace
