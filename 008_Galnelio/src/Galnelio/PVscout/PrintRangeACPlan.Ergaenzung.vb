@@ -112,6 +112,21 @@ Namespace Galnelio.PVscout
             m_CursorY += p_abstand
         End Sub
 
+        ''' <summary>Ein Abstand des Layouts (mm) in Zeichenkoordinaten, wie Skaliere.</summary>
+        Private Function GetHoleUebereNormKonfiguration(ByVal p_mm As Single) As Single
+            Return Me.Skaliere(p_mm)
+        End Function
+
+        ''' <summary>Ein Betrag auf zwei Nachkommastellen gerundet (kaufmännisch).</summary>
+        Private Function RundeWert(ByVal p_wert As Decimal) As Decimal
+            Return Math.Round(p_wert, 2, MidpointRounding.AwayFromZero)
+        End Function
+
+        ''' <summary>Eine Zahl mit p_stellen Nachkommastellen und ihrer Einheit, für die Infobox des Deckblatts.</summary>
+        Private Function KuerzeZahl(ByVal p_wert As Decimal, ByVal p_stellen As Integer, ByVal p_einheit As String) As String
+            Return p_wert.ToString("N" & CStr(p_stellen)) & " " & p_einheit
+        End Function
+
     End Class
 
 End Namespace
