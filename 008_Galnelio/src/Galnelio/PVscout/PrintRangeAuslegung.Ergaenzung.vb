@@ -134,5 +134,15 @@ Partial Public Class PrintRangeAuslegung
         Return True
     End Function
 
+    ''' <summary>Ob die Kabelstrecke im Strang schon gezählt ist (in der Liste der gedruckten Strecken steht).</summary>
+    Private Function istKabelStreckeBereitsVorhanden(ByVal p_kabelStrecke As Global.PVscout.Artikel.KabelStrecke) As Boolean
+        Return m_verkabelungKabelstreckenListePrinting.Contains(p_kabelStrecke)
+    End Function
+
+    ''' <summary>Ob die Kabelstrecke zwei Zeilen braucht (doppelte Verkabelung), wie checkDoppelteVerkabelung.</summary>
+    Private Function benoetigtKabelStreckeZweiZeilen(ByVal p_kabelStrecke As Global.PVscout.Artikel.KabelStrecke) As Boolean
+        Return Me.checkDoppelteVerkabelung(p_kabelStrecke)
+    End Function
+
 End Class
 End Namespace
