@@ -144,5 +144,16 @@ Partial Public Class PrintRangeAuslegung
         Return Me.checkDoppelteVerkabelung(p_kabelStrecke)
     End Function
 
+    ''' <summary>
+    ''' Der Halbkreis der Schirmung über der Verbindungsleitung, in der Mitte des Abschnitts (p_x vom
+    ''' Cursor), so hoch wie der Strich einer Kabelstrecke.
+    ''' </summary>
+    Private Sub zeichneSchirmungsHalbkreis(ByVal p_x As Single)
+        Dim radius As Single = m_verkabelungStrichHoehe / 2
+        Dim mitteY As Single = m_CursorY + (m_AuslegungSchaltbildHeight / 2)
+        If radius <= 0 Then Return
+        PrintEngine.doPrintArc(m_penBlackAuslegungNormal, m_CursorX + p_x - radius, mitteY - radius, 2 * radius, 2 * radius, 180, 180)
+    End Sub
+
 End Class
 End Namespace
