@@ -155,5 +155,13 @@ Partial Public Class PrintRangeAuslegung
         PrintEngine.doPrintArc(m_penBlackAuslegungNormal, m_CursorX + p_x - radius, mitteY - radius, 2 * radius, 2 * radius, 180, 180)
     End Sub
 
+    ''' <summary>
+    ''' Die Anzahl der Stränge oben und unten an den Strich einer Kabelstrecke, wie
+    ''' zeichneVerkablungsAnzahlStraenge mit zwei Zahlen.
+    ''' </summary>
+    Private Sub ZeichneAbstandZwischenPunktenFarbigBeschriften(ByVal p_width As Single, ByVal p_anzahlOben As Integer, ByVal p_anzahlUnten As Integer, ByVal p_OffsetY1 As Single, ByVal p_OffsetY2 As Single)
+        Me.zeichneVerkablungsAnzahlStraenge(p_width, p_anzahlOben, p_anzahlUnten, p_OffsetY1, p_OffsetY2)
+    End Sub
+
 End Class
 End Namespace
