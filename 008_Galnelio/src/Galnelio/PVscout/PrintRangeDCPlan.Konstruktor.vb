@@ -46,14 +46,19 @@ Namespace Galnelio.PVscout
         End Sub
 
         ''' <summary>
-        ''' Auslassungspunkte zwischen zwei gleichen Teilen des Plans (die weiteren sind nicht gezeichnet):
-        ''' drei Punkte senkrecht um p_x/p_y, über die Höhe p_hoehe verteilt.
+        ''' Auslassungspunkte zwischen zwei gleichen Teilen des Plans (die weiteren sind nicht gezeichnet),
+        ''' wie ZeichenDreiPunkte. Die Teile des Plans rufen sie auch als YposBerechnung und ZeichneKnotenpunkt.
         ''' </summary>
-        Private Sub ZeichneAuslassungspunkte(ByVal p_hoehe As Single, ByVal p_x As Single, ByVal p_y As Single)
-            Dim durchmesser As Single = p_hoehe / 10
-            For Each versatz As Single In New Single() {-p_hoehe / 4, 0, p_hoehe / 4}
-                PrintEngine.doPrintEllipse(Brushes.Black, p_x - durchmesser / 2, p_y + versatz - durchmesser / 2, durchmesser, durchmesser)
-            Next
+        Private Sub ZeichneAuslassungspunkte(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
+        End Sub
+
+        Private Sub YposBerechnung(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
+        End Sub
+
+        Private Sub ZeichneKnotenpunkt(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
         End Sub
 
     End Class
