@@ -127,6 +127,16 @@ Namespace Galnelio.PVscout
             Return p_wert.ToString("N" & CStr(p_stellen)) & " " & p_einheit
         End Function
 
+        ''' <summary>Der Stift der Leitungen des AC-Anschlussplans: schwarz in der normalen Strichstärke (getBlack025Solid).</summary>
+        Private Function Druck_ACAnschlussplan_Pen() As Pen
+            Return getBlack025Solid()
+        End Function
+
+        ''' <summary>Der gepunktete Stift des AC-Anschlussplans in der normalen Strichstärke (getBlack025Dotedt).</summary>
+        Private Function Druck_ACAnschlussplan_PenDotted() As Pen
+            Return getBlack025Dotedt()
+        End Function
+
     End Class
 
 End Namespace

@@ -394,7 +394,7 @@ Partial Public Class PrintRangeACPlan
                 ' print returns True for every call made while m_ACPlan was set, including the
                 ' call that finishes the plan. hasMorePages reports the end afterwards through the
                 ' cleared m_ACPlan.
-                If Me.druckeACPlanSeite(PrintEngine.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
+                If Me.drucke_ACPlan(PrintEngine.doPrintFrame(True, False, PrintEngine.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM"), False, False, Nothing)) Then
                     Me.m_ACPlan = False
                     Me.m_aktuelleUnterseite_ACPlan = 0
                     If Galnelio.PrintEngine.MultiSeitenDruck Then
@@ -408,7 +408,7 @@ Partial Public Class PrintRangeACPlan
                     Call PrintEngine.setMultiSeitenAnzahl(Galnelio.PrintEngine.dictAnzahlen(6), Me.SeitenAnzahl_ACPlan)
                 End If
 
-                If Me.druckeACPlanSeite(PrintEngine.doPrintFrame(True, False, CStr(R.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM", Me.printing.Sprache))), False, False, Nothing) Then
+                If Me.drucke_ACPlan(PrintEngine.doPrintFrame(True, False, PrintEngine.getText("ELECTRICAL_SINGLE_LINE_DIAGRAM"), False, False, Nothing)) Then
                     Me.m_ACPlan = False
                     Me.m_aktuelleUnterseite_ACPlan = 0
                     If Galnelio.PrintEngine.MultiSeitenDruck Then
