@@ -186,7 +186,7 @@ Partial Public Class PrintRangeACPlan
 
     Private m_GesamtseitenAnzahlAnlagenDokumente As Integer
 
-    Private m_stueckliste As Galnelio.Artikel.BillOfMaterials
+    Private m_stueckliste As Galnelio.Stueckliste.BillOfMaterials
 
     ' Einheitliches Maß, welches von Rand zu Rand nichts bedruckbar ist durch die verwendeten Druckers, ( Harter Rand nach oben ) 
     Private m_HardMarginTop_mm As Single
