@@ -16,5 +16,10 @@ Namespace Galnelio.PVscout
             Return Drawing2D.HatchStyle.Percent50
         End Function
 
+        ''' <summary>Die Kontaktdaten des Anwenders, wie doPrintUserdata.</summary>
+        Private Function druckeAnwender(ByVal p_printingArea As RectangleF, ByVal p_kontakt As Galnelio.Kontakt.Anwenderdaten) As RectangleF
+            Return Me.doPrintUserdata(p_printingArea, p_kontakt)
+        End Function
+
     End Class
 End Namespace
