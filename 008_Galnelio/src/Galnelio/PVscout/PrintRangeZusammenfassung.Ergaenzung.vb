@@ -21,5 +21,22 @@ Namespace Galnelio.PVscout
             Return Me.doPrintUserdata(p_printingArea, p_kontakt)
         End Function
 
+        ''' <summary>
+        ''' Der Blitzschutz steht kompakt auf einer Seite, wenn er nicht je Dach (mit den Dachparametern,
+        ''' ModStyleVerwaltung.BlitzschutzDachparameterAktiv) gedruckt wird.
+        ''' </summary>
+        Private ReadOnly Property BlitzschutzKompakt As Boolean
+            Get
+                Return Not ModStyleVerwaltung.BlitzschutzDachparameterAktiv()
+            End Get
+        End Property
+
+        ''' <summary>Die Daten des Lastprofils werden gedruckt, wenn der Verbrauch freigeschaltet ist (ModStyleVerwaltung.VerbrauchAktiv).</summary>
+        Private ReadOnly Property LastprofilDruckenAktiv As Boolean
+            Get
+                Return ModStyleVerwaltung.VerbrauchAktiv()
+            End Get
+        End Property
+
     End Class
 End Namespace
