@@ -134,9 +134,9 @@ Partial Public Class PrintRangeAuslegung
         Return True
     End Function
 
-    ''' <summary>Ob die Kabelstrecke im Strang schon gezählt ist (in der Liste der gedruckten Strecken steht).</summary>
+    ''' <summary>Ob die Kabelstrecke im Strang schon gezählt ist, wie verkabelungKabelstreckenListContainsKabelStrecke.</summary>
     Private Function istKabelStreckeBereitsVorhanden(ByVal p_kabelStrecke As Global.PVscout.Artikel.KabelStrecke) As Boolean
-        Return m_verkabelungKabelstreckenListePrinting.Contains(p_kabelStrecke)
+        Return Me.verkabelungKabelstreckenListContainsKabelStrecke(p_kabelStrecke)
     End Function
 
     ''' <summary>Ob die Kabelstrecke zwei Zeilen braucht (doppelte Verkabelung), wie checkDoppelteVerkabelung.</summary>
