@@ -137,6 +137,12 @@ Namespace Galnelio.PVscout
             Return getBlack025Dotedt()
         End Function
 
+        ''' <summary>Das Symbol einer Sicherung im AC-Schaltplan, wie ZeichneSicherung.</summary>
+        Private Sub zeichneSicherungsSymbol(ByVal p_TypDerSicherung As Galnelio.Typ.Sicherungstyp, ByVal p_QuerFormat As Boolean, ByVal p_Pen As Pen, ByVal p_Brush As Brush,
+                                            ByVal p_Xstart As Single, ByVal p_Xende As Single, ByVal P_Xsicherung As Single, ByVal p_Y As Single, ByVal p_Breite As Single, ByVal p_Hoehe As Single)
+            Me.ZeichneSicherung(p_TypDerSicherung, p_QuerFormat, p_Pen, p_Brush, p_Xstart, p_Xende, P_Xsicherung, p_Y, p_Breite, p_Hoehe)
+        End Sub
+
     End Class
 
 End Namespace
