@@ -22,6 +22,11 @@ Partial Public Class PrintRangeDachzeichnung
         End Using
     End Sub
 
+    ''' <summary>Die Legende der Strangverschaltung in ihrem Kasten, wie druckeLegendeStrangverschaltung.</summary>
+    Private Function druckeStrangverschaltung(ByVal p_printingArea As RectangleF, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung) As RectangleF
+        Return Me.druckeLegendeStrangverschaltung(p_printingArea, p_DDZ)
+    End Function
+
     ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
     Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
         Dim winkel As Double = p_winkel Mod 360
