@@ -27,6 +27,23 @@ Partial Public Class PrintRangeDachzeichnung
         Return Me.druckeLegendeStrangverschaltung(p_printingArea, p_DDZ)
     End Function
 
+    ''' <summary>Die Schrift der Legenden und Infoblöcke, wie FontStandard.</summary>
+    Private Function getStandardSchrift() As Font
+        Return Me.FontStandard
+    End Function
+
+    ''' <summary>Die Schrift der Überschriften der Blöcke, wie FontUeberschrift.</summary>
+    Private Function getUeberschriftSchrift() As Font
+        Return Me.FontUeberschrift
+    End Function
+
+    ''' <summary>Die fette Schrift der Kopfzeile eines Blocks, wie FontFat (die Schrift der Blocküberschriften).</summary>
+    Private ReadOnly Property FontFatHead() As Font
+        Get
+            Return Me.FontFat
+        End Get
+    End Property
+
     ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
     Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
         Dim winkel As Double = p_winkel Mod 360
