@@ -192,6 +192,8 @@ Namespace GUI.Report
         Friend WithEvents labelSelected As New Galnelio.Controls.LabelLanguage
         Friend WithEvents panelAuswahl As New Galnelio.Controls.Panel
         Friend WithEvents pnlKunde As New Galnelio.Controls.Panel
+        ' Der Bereich der Gebäudedetails der mehrseitigen Präsentation (Teil 4).
+        Friend WithEvents nodeGebaeudedetails As New Galnelio.Controls.Panel
 
     End Class
 End Namespace
