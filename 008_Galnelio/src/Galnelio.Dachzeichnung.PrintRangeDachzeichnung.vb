@@ -83,7 +83,7 @@ Partial Public Class PrintRangeDachzeichnung
             ' The font is scaled up by p_faktor for measuring, and each measured size is divided
             ' by p_faktor again. For example, 60 x 20 at p_faktor 20 becomes 3 x 1 in module
             ' units.
-            objSchriftart = New Font(FontTexteStruktur.GetFontAriel.Name, 1.0F * p_faktor, FontStyle.Regular)
+            objSchriftart = New Font(Global.Style.Font.Allgemein.getDefaultFontFamily(), 1.0F * p_faktor, FontStyle.Regular)
             objSz = New SizeF
 
             If pvmodul.Ballastierung IsNot Nothing Then
