@@ -143,6 +143,16 @@ Namespace Galnelio.PVscout
             Me.ZeichneSicherung(p_TypDerSicherung, p_QuerFormat, p_Pen, p_Brush, p_Xstart, p_Xende, P_Xsicherung, p_Y, p_Breite, p_Hoehe)
         End Sub
 
+        ''' <summary>Nach einer neuen Blattgröße die Ränder und Spalten des Plans neu rechnen, wie ErrechneAbstaende.</summary>
+        Private Sub SetInitPaperSize()
+            Me.ErrechneAbstaende()
+        End Sub
+
+        ''' <summary>Der Zuschlag (mm) zur Texthöhe eines Tabellenkopfs, in Zeichenkoordinaten wie Skaliere.</summary>
+        Private Function HeaderAdditionHeight(ByVal p_mm As Single) As Single
+            Return Me.Skaliere(p_mm)
+        End Function
+
     End Class
 
 End Namespace
