@@ -109,6 +109,25 @@ Namespace Galnelio.PVscout
       Return hoehe + 2
     End Function
 
+    ''' <summary>Die Zeichenfläche der aktuellen Seite, wie Graphics.</summary>
+    Public ReadOnly Property MyGraphic() As Graphics
+      Get
+        Return Me.Graphics
+      End Get
+    End Property
+
+    ''' <summary>Verschiebt den Ursprung der Zeichenfläche um p_dx/p_dy (mm); mit den Gegenwerten wieder zurück.</summary>
+    Public Sub drucke_TranslateCoordinates(ByVal p_dx As Single, ByVal p_dy As Single)
+      If Me.Graphics Is Nothing Then Return
+      Me.Graphics.TranslateTransform(p_dx, p_dy)
+    End Sub
+
+    ''' <summary>Dreht die Zeichenfläche um p_winkel_grad im Uhrzeigersinn (y nach unten); mit dem Gegenwinkel wieder zurück.</summary>
+    Public Sub drucke_dreheZeichnungImUhrzeigersinn(ByVal p_winkel_grad As Single)
+      If Me.Graphics Is Nothing Then Return
+      Me.Graphics.RotateTransform(p_winkel_grad)
+    End Sub
+
     ''' <summary>Der Bereich unter einem gedruckten Teil, wie transformRectangleF.</summary>
     Public Function verschiebeBereich(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
       Return transformRectangleF(p_rect, p_dx, p_dy)
