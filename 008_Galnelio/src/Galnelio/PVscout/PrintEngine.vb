@@ -128,6 +128,32 @@ Namespace Galnelio.PVscout
       Me.Graphics.RotateTransform(p_winkel_grad)
     End Sub
 
+    ''' <summary>Ein Linienzug durch die Punkte; ohne Zeichenfläche nichts.</summary>
+    Public Sub DrawLines(ByVal p_pen As Pen, ByVal p_punkte() As PointF)
+      If Me.Graphics Is Nothing OrElse p_punkte Is Nothing OrElse p_punkte.Length < 2 Then Return
+      Me.Graphics.DrawLines(p_pen, p_punkte)
+    End Sub
+
+    ''' <summary>Schreibt den Text in das Rechteck, wie doPrintText.</summary>
+    Public Sub DrawText(ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_Alignment As Alignment)
+      Me.doPrintText(p_text, p_font, p_rect, p_Alignment)
+    End Sub
+
+    ''' <summary>Ein Hinweistext in seinem Rechteck, wie doPrintText.</summary>
+    Public Sub doPrintHinweis(ByVal p_text As String, ByVal p_font As Font, ByVal p_rect As RectangleF, ByVal p_Alignment As Alignment)
+      Me.doPrintText(p_text, p_font, p_rect, p_Alignment)
+    End Sub
+
+    ''' <summary>Ein Bild in das Rechteck (mm), wie doPrintImage.</summary>
+    Public Sub DrawImage(ByVal p_image As Image, ByVal p_x As Single, ByVal p_y As Single, ByVal p_width As Single, ByVal p_height As Single)
+      Me.doPrintImage(p_image, p_x, p_y, p_width, p_height)
+    End Sub
+
+    ''' <summary>Eine Zwischenüberschrift in der eigenen Schrift, wie doPrintHeadlineSub mit Schrift.</summary>
+    Public Function doPrintHeadlineCustom(ByVal p_auchDrucken As Boolean, ByVal p_printingArea As RectangleF, ByVal p_HeadlineText As String, ByVal p_font As Font) As Single
+      Return Me.doPrintHeadlineSub(p_auchDrucken, p_printingArea, p_HeadlineText, p_font)
+    End Function
+
     ''' <summary>Der Bereich unter einem gedruckten Teil, wie transformRectangleF.</summary>
     Public Function verschiebeBereich(ByVal p_rect As RectangleF, ByVal p_dx As Single, ByVal p_dy As Single) As RectangleF
       Return transformRectangleF(p_rect, p_dx, p_dy)

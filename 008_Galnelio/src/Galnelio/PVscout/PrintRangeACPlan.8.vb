@@ -19,7 +19,7 @@ Partial Public Class PrintRangeACPlan
         Dim rektangel As RectangleF
 
         text = CStr(PrintEngine.getText(""))
-        textgroesse = Me.Print.Graphics.MeasureString(text, Me.m_fontArial6Regular)
+        textgroesse = Me.Graphics.MeasureString(text, Me.m_fontArial6Regular)
         stringhoehe = textgroesse.Height
         ' The footer sits flush with the bottom edge of the region and is exactly one measured
         ' text line high.
