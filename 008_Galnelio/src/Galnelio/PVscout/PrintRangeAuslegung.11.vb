@@ -328,10 +328,10 @@ Namespace Galnelio.PVscout
         Private Function checkDoppelteVerkabelung(ByVal p_kabelStrecke As KabelStrecke) _
             As Boolean
 
-            If p_kabelStrecke.Typ = _
+            If p_kabelStrecke.StreckenTyp = _
                 Galnelio.Typ.Strecke.VERBINDUNGSLEITUNG _
                 OrElse _
-                p_kabelStrecke.Typ = _
+                p_kabelStrecke.StreckenTyp = _
                     Galnelio.Typ.Strecke.METERWARE Then
 
                 Return True

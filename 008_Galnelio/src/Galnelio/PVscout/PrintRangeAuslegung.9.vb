@@ -112,7 +112,7 @@ Namespace Galnelio.PVscout
             If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
                 ' Each element is cast to Artikel.KabelStrecke as the loop runs, so the MV1 route
                 ' list must hold only that type, or InvalidCastException is thrown.
-                For Each kurve As Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.MV1.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.MV1.ToString()).ToArray(), IStrecke())
                     ' A connection lead counts only when its connector type is STECKER. Every
                     ' other route type counts once per route, whatever its connector.
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
@@ -207,7 +207,7 @@ Namespace Galnelio.PVscout
             If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
                 ' Same counting rule as for the MV1 routes, applied to the routes stored under the
                 ' WR key.
-                For Each kurve As Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.WR.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.WR.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
                         If kurve.Steckertyp.Equals(Stecker.STECKER) Then
                             anzahlstraengeYStecWR += 1
@@ -252,7 +252,7 @@ Namespace Galnelio.PVscout
             If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
                 ' Same counting rule as for the MV1 routes, applied to the routes stored under the
                 ' DCF key.
-                For Each kurve As Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.DCF.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.DCF.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
                         If kurve.Steckertyp.Equals(Stecker.STECKER) Then
                             anzahlStraengeMV += 1
