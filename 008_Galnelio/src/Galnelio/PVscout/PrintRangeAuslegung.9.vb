@@ -116,7 +116,7 @@ Namespace Galnelio.PVscout
                     ' A connection lead counts only when its connector type is STECKER. Every
                     ' other route type counts once per route, whatever its connector.
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
-                        If kurve.Steckertyp.Equals(Stecker.STECKER) Then
+                        If kurve.Stecker.Equals(Stecker.STECKER) Then
                             anzahlStraengeYSMV1 += 1
                         End If
                     Else
@@ -209,7 +209,7 @@ Namespace Galnelio.PVscout
                 ' WR key.
                 For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.WR.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
-                        If kurve.Steckertyp.Equals(Stecker.STECKER) Then
+                        If kurve.Stecker.Equals(Stecker.STECKER) Then
                             anzahlstraengeYStecWR += 1
                         End If
                     Else
@@ -254,7 +254,7 @@ Namespace Galnelio.PVscout
                 ' DCF key.
                 For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.DCF.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
-                        If kurve.Steckertyp.Equals(Stecker.STECKER) Then
+                        If kurve.Stecker.Equals(Stecker.STECKER) Then
                             anzahlStraengeMV += 1
                         End If
                     Else
