@@ -114,7 +114,7 @@ Public Class PrintRangeMonitoring
 				If cVerschaltung.getPVModulAnMPPT(iStrang) IsNot Nothing Then
 					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45326)), cVerschaltung.getPVModulAnMPPT(iStrang).Hersteller, fPrintingArea1.Width / 2)
 					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45402)), cVerschaltung.getPVModulAnMPPT(iStrang).ToString, fPrintingArea1.Width / 2)
-					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45480)), cVerschaltung.getPVModulAnMPPT(iStrang).Zelltechnologie.ToString, fPrintingArea1.Width / 2)
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45480)), cVerschaltung.getPVModulAnMPPT(iStrang).Zellenmaterial.ToString, fPrintingArea1.Width / 2)
 				Else
 					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45326)), "", fPrintingArea1.Width / 2)
 					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45402)), "", fPrintingArea1.Width / 2)
