@@ -45,6 +45,22 @@ Namespace Galnelio.PVscout
             Next
         End Sub
 
+        ''' <summary>
+        ''' Auslassungspunkte zwischen zwei gleichen Teilen des Plans (die weiteren sind nicht gezeichnet),
+        ''' wie ZeichenDreiPunkte. Die Teile des Plans rufen sie auch als YposBerechnung und ZeichneKnotenpunkt.
+        ''' </summary>
+        Private Sub ZeichneAuslassungspunkte(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
+        End Sub
+
+        Private Sub YposBerechnung(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
+        End Sub
+
+        Private Sub ZeichneKnotenpunkt(ByVal p_MaxAbstand As Single, ByVal p_xPosition As Single, ByVal p_yStartPositionMitte As Single)
+            Me.ZeichenDreiPunkte(p_MaxAbstand, p_xPosition, p_yStartPositionMitte)
+        End Sub
+
     End Class
 
 End Namespace
