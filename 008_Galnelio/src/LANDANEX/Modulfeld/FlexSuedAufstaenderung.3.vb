@@ -14,26 +14,26 @@ Partial Public Class FlexSuedAufstaenderung
 
         ' b1 is only used to look up table values. b3 holds the lower limit and b2 the upper one,
         ' and the interpolation relies on this order.
-        b3 = b1.getKraftbeiwert(p_Modulanstellwinkel, GrenzKleiner, p_Zone, p_Reihe, p_Modul)
-        b2 = b1.getKraftbeiwert(p_Modulanstellwinkel, GrenzGroesser, p_Zone, p_Reihe, p_Modul)
+        b3 = b1.getKraftbeiwertSued(p_Modulanstellwinkel, GrenzKleiner, p_Zone, p_Reihe, p_Modul)
+        b2 = b1.getKraftbeiwertSued(p_Modulanstellwinkel, GrenzGroesser, p_Zone, p_Reihe, p_Modul)
 
         Dim r As New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte(b3)
         ' Linear interpolation between the two table limits. Example: limits 10 and 20, value 15,
         ' Fgpv 0.4 and 0.6 gives 0.4 + 0.2 / 10 * 5 = 0.5. The limits must differ, because equal
         ' limits make this a division by zero.
-        r.Fgpv = b3.Fgpv + (b2.Fgpv - b3.Fgpv) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)
-        r.Fgph = b3.Fgph + (b2.Fgph - b3.Fgph) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)
+        r.Verschieben_cFx = b3.Verschieben_cFx + (b2.Verschieben_cFx - b3.Verschieben_cFx) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)
+        r.Verschieben_cFy = b3.Verschieben_cFy + (b2.Verschieben_cFy - b3.Verschieben_cFy) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)
         ' Cath is scaled by anzahlMod and Cv by anzahlModVertikal, while Fgpv and Fgph stay
         ' unscaled.
-        r.Cath = (b3.Cath + (b2.Cath - b3.Cath) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)) * Me.anzahlMod
+        r.Verschieben_cFz = (b3.Verschieben_cFz + (b2.Verschieben_cFz - b3.Verschieben_cFz) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)) * Me.anzahlMod
         ' Fatv is the resultant of the interpolated Fgpv and Fgph. It is rounded to two decimals
         ' before it is scaled by the module count. Example: 0.3 and 0.4 give 0.5.
-        r.Fatv = Math.Round(Math.Sqrt(Math.Pow(r.Fgpv, 2) + Math.Pow(r.Fgph, 2)), 2) * Me.anzahlMod
-        r.Cv = (b3.Cv + (b2.Cv - b3.Cv) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)) * Me.anzahlModVertikal
+        r.Verschieben_cFxy = Math.Round(Math.Sqrt(Math.Pow(r.Verschieben_cFx, 2) + Math.Pow(r.Verschieben_cFy, 2)), 2) * Me.anzahlMod
+        r.Abheben_cFz = (b3.Abheben_cFz + (b2.Abheben_cFz - b3.Abheben_cFz) / (GrenzGroesser - GrenzKleiner) * (p_vergleichsWert - GrenzKleiner)) * Me.anzahlModVertikal
 
         ' The result carries p_vergleichsWert instead of a table limit, so callers see the
         ' interpolated position. r only holds the intermediate values.
-        Return New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte(p_Modulanstellwinkel, p_vergleichsWert, p_Zone, p_Reihe, p_Modul, r.Fgpv, r.Fgph, r.Cath, r.Fatv, r.Cv)
+        Return New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte(p_Modulanstellwinkel, p_vergleichsWert, p_Zone, p_Reihe, p_Modul, r.Verschieben_cFx, r.Verschieben_cFy, r.Verschieben_cFz, r.Verschieben_cFxy, r.Abheben_cFz)
     End Function
 
     Private Function getBallastGegenAbheben_kg(ByVal p_vergleichsWert As Integer, ByVal p_Modulanstellwinkel As Integer, ByVal p_Zone As Renvotro.Gestellsystem.Ballastberechnung.Zone, ByVal p_Reihe As Renvotro.Gestellsystem.Ballastberechnung.Reihe, ByVal p_Modul As Renvotro.Gestellsystem.Ballastberechnung.Modul) As Double
@@ -43,9 +43,9 @@ Partial Public Class FlexSuedAufstaenderung
             ' Division by 9.81 turns force into kilograms. The south variant additionally
             ' multiplies by a_Konsole. The frame's own weight is subtracted, so the result can be
             ' negative.
-            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * b.Cv * Me.a_Konsole * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * b.Abheben_cFz * Me.a_Konsole * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81) - (Me.Gestellgewicht * Me.Steghohe)
         Else
-            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * b.Cv * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * b.Abheben_cFz * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81) - (Me.Gestellgewicht * Me.Steghohe)
         End If
     End Function
 
@@ -55,9 +55,9 @@ Partial Public Class FlexSuedAufstaenderung
         If Me.istSuedAufstaenderung Then
             ' The resultant Fatv is shared across KonsoleAnzahl, which must not be zero. In the
             ' south variant it is weighted by i_aKonsole and Cath by i_aZugstab.
-            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * (b.Fatv * Me.i_aKonsole / Me.Gestellsystem.KonsoleAnzahl + (b.Cath * Me.i_aZugstab))) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * (b.Verschieben_cFxy * Me.i_aKonsole / Me.Gestellsystem.KonsoleAnzahl + (b.Verschieben_cFz * Me.i_aZugstab))) - (Me.Gestellgewicht * Me.Steghohe)
         Else
-            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * ((b.Fatv / Me.Gestellsystem.KonsoleAnzahl) + (b.Cath))) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * ((b.Verschieben_cFxy / Me.Gestellsystem.KonsoleAnzahl) + (b.Verschieben_cFz))) - (Me.Gestellgewicht * Me.Steghohe)
         End If
     End Function
 

@@ -31,27 +31,27 @@ Namespace Renvotro.Modulfeld
             leererBeiwert = New Gestellsystem.Ballastberechnung.Kraftbeiwerte
             ' An empty instance is created only so its getBeiwert can look up the table rows for
             ' both entries.
-            untererBeiwert = leererBeiwert.getBeiwert(p_Modulanstellwinkel, untererWert, p_Zone, p_Reihe, p_Modul)
-            obererBeiwert = leererBeiwert.getBeiwert(p_Modulanstellwinkel, obererWert, p_Zone, p_Reihe, p_Modul)
+            untererBeiwert = leererBeiwert.getKraftbeiwertOstWest(p_Modulanstellwinkel, untererWert, p_Zone, p_Reihe, p_Modul)
+            obererBeiwert = leererBeiwert.getKraftbeiwertOstWest(p_Modulanstellwinkel, obererWert, p_Zone, p_Reihe, p_Modul)
 
             ' Copying the lower entry keeps its fields that are not overwritten below. Only the
             ' five coefficients set here reach the returned object.
             kraftbeiwert = New Gestellsystem.Ballastberechnung.Kraftbeiwerte(untererBeiwert)
-            kraftbeiwert.AuflastKraftbeiwert = untererBeiwert.AuflastKraftbeiwert + (obererBeiwert.AuflastKraftbeiwert - untererBeiwert.AuflastKraftbeiwert) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)
-            kraftbeiwert.WindLastKraftbeiwert = untererBeiwert.WindLastKraftbeiwert + (obererBeiwert.WindLastKraftbeiwert - untererBeiwert.WindLastKraftbeiwert) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)
+            kraftbeiwert.Verschieben_cFx = untererBeiwert.Verschieben_cFx + (obererBeiwert.Verschieben_cFx - untererBeiwert.Verschieben_cFx) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)
+            kraftbeiwert.Verschieben_cFy = untererBeiwert.Verschieben_cFy + (obererBeiwert.Verschieben_cFy - untererBeiwert.Verschieben_cFy) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)
             ' The interpolated value is multiplied by kombWV, so the returned coefficient already
             ' includes that factor.
-            kraftbeiwert.EigenLastKraftbeiwert = (untererBeiwert.EigenLastKraftbeiwert + (obererBeiwert.EigenLastKraftbeiwert - untererBeiwert.EigenLastKraftbeiwert) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)) * kombWV
+            kraftbeiwert.Verschieben_cFz = (untererBeiwert.Verschieben_cFz + (obererBeiwert.Verschieben_cFz - untererBeiwert.Verschieben_cFz) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)) * kombWV
             ' This is the magnitude of the interpolated Auflast and WindLast coefficients, so it
             ' must come after those two lines. Example: 0.3 and 0.4 give 0.5, which is rounded to
             ' two places and then multiplied by kombWV.
-            kraftbeiwert.ReaktionsKraftbeiwertParallel = Math.Round(Math.Sqrt(Math.Pow(kraftbeiwert.AuflastKraftbeiwert, 2) + Math.Pow(kraftbeiwert.WindLastKraftbeiwert, 2)), 2) * kombWV
+            kraftbeiwert.Verschieben_cFxy = Math.Round(Math.Sqrt(Math.Pow(kraftbeiwert.Verschieben_cFx, 2) + Math.Pow(kraftbeiwert.Verschieben_cFy, 2)), 2) * kombWV
             ' Unlike the two lines above, this coefficient is scaled by kombWA, not kombWV.
-            kraftbeiwert.ReaktionsKraftbeiwertSenkrecht = (untererBeiwert.ReaktionsKraftbeiwertSenkrecht + (obererBeiwert.ReaktionsKraftbeiwertSenkrecht - untererBeiwert.ReaktionsKraftbeiwertSenkrecht) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)) * kombWA
+            kraftbeiwert.Abheben_cFz = (untererBeiwert.Abheben_cFz + (obererBeiwert.Abheben_cFz - untererBeiwert.Abheben_cFz) / (obererWert - untererWert) * (p_vergleichsWert - untererWert)) * kombWA
 
             ' The result is keyed by the actual comparison value, not by the table entries around
             ' it.
-            Return New Gestellsystem.Ballastberechnung.Kraftbeiwerte(p_Modulanstellwinkel, p_vergleichsWert, p_Zone, p_Reihe, p_Modul, kraftbeiwert.AuflastKraftbeiwert, kraftbeiwert.WindLastKraftbeiwert, kraftbeiwert.EigenLastKraftbeiwert, kraftbeiwert.ReaktionsKraftbeiwertParallel, kraftbeiwert.ReaktionsKraftbeiwertSenkrecht)
+            Return New Gestellsystem.Ballastberechnung.Kraftbeiwerte(p_Modulanstellwinkel, p_vergleichsWert, p_Zone, p_Reihe, p_Modul, kraftbeiwert.Verschieben_cFx, kraftbeiwert.Verschieben_cFy, kraftbeiwert.Verschieben_cFz, kraftbeiwert.Verschieben_cFxy, kraftbeiwert.Abheben_cFz)
         End Function
 
         Private Function getBallastGegenAbheben_kg(ByVal p_vergleichsWert As Integer, ByVal p_Modulanstellwinkel As Integer, p_Zone As Gestellsystem.Ballastberechnung.Zone, ByVal p_Reihe As Gestellsystem.Ballastberechnung.Reihe, ByVal p_Modul As Gestellsystem.Ballastberechnung.Modul) As Double
@@ -63,10 +63,10 @@ Namespace Renvotro.Modulfeld
                 ' Multiplying by 1000 and dividing by 9.81 converts kN into kg. The own weight of
                 ' the mounting is subtracted, so the result can be negative. Only this branch
                 ' includes the limited gust pressure.
-                Return getRausVektor_Laengs * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * kraftbeiwert.ReaktionsKraftbeiwertSenkrecht * BoenstaudruckLimitiert_kNproqm * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
+                Return getRausVektor_Laengs * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * kraftbeiwert.Abheben_cFz * BoenstaudruckLimitiert_kNproqm * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
             End If
             '   breit
-            Return getRausVektor_Laengs * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * kraftbeiwert.ReaktionsKraftbeiwertSenkrecht * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
+            Return getRausVektor_Laengs * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * kraftbeiwert.Abheben_cFz * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
 
         End Function
 
@@ -80,10 +80,10 @@ Namespace Renvotro.Modulfeld
                 ' Math.Cos expects radians, so the roof deviation is used as an angle in radians.
                 ' In this branch both coefficients are weighted by row and mounting weights, while
                 ' the branch below adds them unweighted.
-                Return MuCoeff_EW * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 * (kraftbeiwert.ReaktionsKraftbeiwertParallel * getEigengewichtVerbauteReiheLaengs() / Math.Cos(Me.getGeneigteDachflaecheAbweichung1) + kraftbeiwert.EigenLastKraftbeiwert * getEigengewichtAufstaenderungQuer()) - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
+                Return MuCoeff_EW * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 * (kraftbeiwert.Verschieben_cFxy * getEigengewichtVerbauteReiheLaengs() / Math.Cos(Me.getGeneigteDachflaecheAbweichung1) + kraftbeiwert.Verschieben_cFz * getEigengewichtAufstaenderungQuer()) - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
             End If
             '   breit
-            Return MuCoeff_EW * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 * (kraftbeiwert.ReaktionsKraftbeiwertParallel / Math.Cos(Me.getGeneigteDachflaecheAbweichung1) + kraftbeiwert.EigenLastKraftbeiwert) - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
+            Return MuCoeff_EW * AG_Fleche * 1000 * getLangesModulfeldMaxLaengeKuerzereReihe * getKraftUmrechnungsfaktor / gLaengszusatz / 9.81 * (kraftbeiwert.Verschieben_cFxy / Math.Cos(Me.getGeneigteDachflaecheAbweichung1) + kraftbeiwert.Verschieben_cFz) - getEigengewichtAufstaenderungLaengs_kNproqm * getLangesModulfeldMaxLaengeKuerzereReihe
 
 
         End Function

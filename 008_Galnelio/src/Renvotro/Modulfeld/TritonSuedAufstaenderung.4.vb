@@ -22,9 +22,9 @@ Partial Public Class TritonSuedAufstaenderung
 
         wert = New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte
 
-        kraftbeiwertUnten = CType(wert.getKraftbeiwerte(p_Modulanstellwinkel, wert_unten, p_Zone, p_Reihe, p_Modul), Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte)
+        kraftbeiwertUnten = CType(wert.getKraftbeiwertSued(p_Modulanstellwinkel, wert_unten, p_Zone, p_Reihe, p_Modul), Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte)
 
-        kraftbeiwertoben = CType(wert.getKraftbeiwerte(p_Modulanstellwinkel, wert_oben, p_Zone, p_Reihe, p_Modul), Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte)
+        kraftbeiwertoben = CType(wert.getKraftbeiwertSued(p_Modulanstellwinkel, wert_oben, p_Zone, p_Reihe, p_Modul), Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte)
 
         ' Starts as a copy of the lower row; only the coefficients set below are used afterwards.
         r_ergebnis = New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte(kraftbeiwertUnten)
@@ -34,22 +34,22 @@ Partial Public Class TritonSuedAufstaenderung
             ' 30, with c_xy 0.4 and 0.6, gives 0.4 + 0.2 / 10 * 5 = 0.5. The two rows must differ
             ' because their difference is the divisor. A value outside the rows is extrapolated
             ' along the same line.
-            .c_xy = kraftbeiwertUnten.c_xy + (kraftbeiwertoben.c_xy - kraftbeiwertUnten.c_xy) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)
-            .c_l = kraftbeiwertUnten.c_l + (kraftbeiwertoben.c_l - kraftbeiwertUnten.c_l) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)
-            .c_n = (kraftbeiwertUnten.c_n + (kraftbeiwertoben.c_n - kraftbeiwertUnten.c_n) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)) * Me.Erntefaktor
+            .Verschieben_cFx = kraftbeiwertUnten.Verschieben_cFx + (kraftbeiwertoben.Verschieben_cFx - kraftbeiwertUnten.Verschieben_cFx) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)
+            .Verschieben_cFy = kraftbeiwertUnten.Verschieben_cFy + (kraftbeiwertoben.Verschieben_cFy - kraftbeiwertUnten.Verschieben_cFy) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)
+            .Verschieben_cFz = (kraftbeiwertUnten.Verschieben_cFz + (kraftbeiwertoben.Verschieben_cFz - kraftbeiwertUnten.Verschieben_cFz) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)) * Me.Erntefaktor
             ' Uses the c_xy and c_l already interpolated above, so it must stay after them.
             ' Example: 0.3 and 0.4 give 0.5. The value is rounded to two decimals before the yield
             ' factor is applied, while c_xy and c_l stay unscaled.
-            .c_t = Math.Round(Math.Sqrt(.c_xy ^ 2 + .c_l ^ 2), 2) * Me.Erntefaktor
+            .Verschieben_cFxy = Math.Round(Math.Sqrt(.Verschieben_cFx ^ 2 + .Verschieben_cFy ^ 2), 2) * Me.Erntefaktor
             ' The vertical coefficient takes its own factor, ErntefaktorVertikal, not Erntefaktor.
-            .c_z = (kraftbeiwertUnten.c_z + (kraftbeiwertoben.c_z - kraftbeiwertUnten.c_z) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)) * Me.ErntefaktorVertikal
+            .Abheben_cFz = (kraftbeiwertUnten.Abheben_cFz + (kraftbeiwertoben.Abheben_cFz - kraftbeiwertUnten.Abheben_cFz) / (wert_oben - wert_unten) * (p_vergleichsWert - wert_unten)) * Me.ErntefaktorVertikal
         End With
 
         ' Built fresh so the result carries the requested comparison value rather than the lower
         ' table row copied into r_ergebnis.
         Return New Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte( _
               p_Modulanstellwinkel, p_vergleichsWert, p_Zone, p_Reihe, p_Modul, _
-              r_ergebnis.c_xy, r_ergebnis.c_l, r_ergebnis.c_n, r_ergebnis.c_t, r_ergebnis.c_z _
+              r_ergebnis.Verschieben_cFx, r_ergebnis.Verschieben_cFy, r_ergebnis.Verschieben_cFz, r_ergebnis.Verschieben_cFxy, r_ergebnis.Abheben_cFz _
               )
 
     End Function
@@ -69,11 +69,11 @@ Partial Public Class TritonSuedAufstaenderung
             ' mass in kg. The own weight MAVW per area is then credited against it, so the result
             ' can be negative. Semiflexible fields also apply the building projection factor
             ' sigma.
-            Return Me.SicherheitsbeiwertAbheben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.c_z * Me.getGebaeudeProjektionsfaktor_sigma * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit()
+            Return Me.SicherheitsbeiwertAbheben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.getGebaeudeProjektionsfaktor_sigma * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit()
         Else
 
             ' Same formula as the semiflexible case, but without the projection factor sigma.
-            Return Me.SicherheitsbeiwertAbheben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.c_z * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertAbheben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit
         End If
 
 
@@ -93,12 +93,12 @@ Partial Public Class TritonSuedAufstaenderung
         If Me.istSemiflexiblesModulfeld Then
             ' The tangential term is divided by the reference value c_ref, so c_ref must not be
             ' zero. Semiflexible fields weight c_t by RahmenHoeheC and c_n by LCTKorrekturfaktor.
-            Return Me.SicherheitsbeiwertVerschieben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.c_t * Me.RahmenHoeheC / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.c_n * LCTKorrekturfaktor) - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertVerschieben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy * Me.RahmenHoeheC / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz * LCTKorrekturfaktor) - MAVW * Me.getModulflaecheEinerEinheit
         Else
 
             ' Sliding resistance is c_t divided by c_ref plus the normal coefficient c_n. Like
             ' lifting, the own weight is subtracted and the result may be negative.
-            Return Me.SicherheitsbeiwertVerschieben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.c_t / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.c_n) - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertVerschieben * Me.getBoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz) - MAVW * Me.getModulflaecheEinerEinheit
         End If
 
 

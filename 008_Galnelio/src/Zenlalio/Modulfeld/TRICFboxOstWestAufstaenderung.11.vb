@@ -23,7 +23,7 @@ Namespace Zenlalio.Modulfeld
             ' revisited.
             If p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck Then
                 PruefeUndSetzeEckBereich = True
-                setzeBereich(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
                 Exit Function
             End If
 
@@ -39,7 +39,7 @@ Namespace Zenlalio.Modulfeld
                 Dim moduleUnterhalb = PvModule.Where(Function(o) o.Left = p_pvm.Left AndAlso o.Top > p_pvm.Top).OrderBy(Function(o) o.Top).ToList
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck
                 PruefeUndSetzeEckBereich = True
-                setzeBereich(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
                 If moduleUnterhalb.Count > 0 Then
                     For index As Integer = 0 To 1
                         ' Abbruchbedingung auffangen
@@ -51,7 +51,7 @@ Namespace Zenlalio.Modulfeld
                             ' The position comes from the row offset, not from the neighbour
                             ' itself. For row 4, the neighbours are written at rows 5 and 6. This
                             ' assumes the column has no gaps.
-                            setzeBereich(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y + (index + 1)), modulBereich, p_pvm.Ausrichtung)
+                            setzeDatenInUebersichtBereiche(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y + (index + 1)), modulBereich, p_pvm.Ausrichtung)
                         End If
                     Next
                 End If
@@ -59,7 +59,7 @@ Namespace Zenlalio.Modulfeld
                 Dim moduleUnterhalb = PvModule.Where(Function(o) o.Left = p_pvm.Left AndAlso o.Top > p_pvm.Top).OrderBy(Function(o) o.Top).ToList
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck
                 PruefeUndSetzeEckBereich = True
-                setzeBereich(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
                 If moduleUnterhalb.Count > 0 Then
                     For index As Integer = 0 To 1
                         ' Abbruchbedingung auffangen
@@ -70,7 +70,7 @@ Namespace Zenlalio.Modulfeld
                         If TypeOf moduleUnterhalb(index) Is PVModulTRICF Then
                             Dim nachbarModul = CType(moduleUnterhalb(index), PVModulTRICF)
                             nachbarModul.Bereich = modulBereich
-                            setzeBereich(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y + (index + 1)), modulBereich, p_pvm.Ausrichtung)
+                            setzeDatenInUebersichtBereiche(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y + (index + 1)), modulBereich, p_pvm.Ausrichtung)
                         End If
                     Next
                 End If
@@ -82,7 +82,7 @@ Namespace Zenlalio.Modulfeld
                 Dim moduleOberhalb = PvModule.Where(Function(o) o.Left = p_pvm.Left AndAlso o.Top < p_pvm.Top).OrderByDescending(Function(o) o.Top).ToList
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck
                 PruefeUndSetzeEckBereich = True
-                setzeBereich(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
                 If moduleOberhalb.Count > 0 Then
                     For index As Integer = 0 To 1
                         ' Abbruchbedingung auffangen
@@ -91,7 +91,7 @@ Namespace Zenlalio.Modulfeld
                         If TypeOf moduleOberhalb(index) Is PVModulTRICF Then
                             Dim nachbarModul = CType(moduleOberhalb(index), PVModulTRICF)
                             nachbarModul.Bereich = modulBereich
-                            setzeBereich(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y - (index + 1)), modulBereich, p_pvm.Ausrichtung)
+                            setzeDatenInUebersichtBereiche(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y - (index + 1)), modulBereich, p_pvm.Ausrichtung)
                         End If
                     Next
                 End If
@@ -99,7 +99,7 @@ Namespace Zenlalio.Modulfeld
                 Dim moduleOberhalb = PvModule.Where(Function(o) o.Left = p_pvm.Left AndAlso o.Top < p_pvm.Top).OrderByDescending(Function(o) o.Top).ToList
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck
                 PruefeUndSetzeEckBereich = True
-                setzeBereich(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalEckBereich, BasisGestellZenlalio.Bereich.Eck, p_pvm.Ausrichtung)
                 If moduleOberhalb.Count > 0 Then
                     For index As Integer = 0 To 1
                         ' Abbruchbedingung auffangen
@@ -108,7 +108,7 @@ Namespace Zenlalio.Modulfeld
                         If TypeOf moduleOberhalb(index) Is PVModulTRICF Then
                             Dim nachbarModul = CType(moduleOberhalb(index), PVModulTRICF)
                             nachbarModul.Bereich = modulBereich
-                            setzeBereich(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y - (index + 1)), modulBereich, p_pvm.Ausrichtung)
+                            setzeDatenInUebersichtBereiche(New Point(PositionOriginalEckBereich.X, PositionOriginalEckBereich.Y - (index + 1)), modulBereich, p_pvm.Ausrichtung)
                         End If
                     Next
                 End If
@@ -137,7 +137,7 @@ Namespace Zenlalio.Modulfeld
             If spaltenListe.Contains(p_Modulfeldaten.IndexSpalte) AndAlso p_pvm.Bereich <> BasisGestellZenlalio.Bereich.Eck Then
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
                 PruefeUndSetzeRandBereichDieErste = True
-                setzeBereich(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
                 Exit Function
             End If
 
@@ -150,7 +150,7 @@ Namespace Zenlalio.Modulfeld
             If moduleOberhalb.Count = 0 Then
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
                 PruefeUndSetzeRandBereichDieErste = True
-                setzeBereich(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
                 ' The upper bound limits marking to at most two neighbours. With no neighbours the
                 ' bound is -1 and the loop does not run. With one neighbour it runs only for index
                 ' 0.
@@ -158,18 +158,18 @@ Namespace Zenlalio.Modulfeld
                     If TypeOf moduleUnterhalb(index) Is PVModulTRICF Then
                         Dim nachbarModul = CType(moduleUnterhalb(index), PVModulTRICF)
                         nachbarModul.Bereich = BasisGestellZenlalio.Bereich.Rand
-                        setzeBereich(PositionOriginalRandBereich, nachbarModul.Bereich, nachbarModul.Ausrichtung)
+                        setzeDatenInUebersichtBereiche(PositionOriginalRandBereich, nachbarModul.Bereich, nachbarModul.Ausrichtung)
                     End If
                 Next
             ElseIf moduleUnterhalb.Count = 0 Then
                 p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
                 PruefeUndSetzeRandBereichDieErste = True
-                setzeBereich(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
+                setzeDatenInUebersichtBereiche(PositionOriginalRandBereich, p_pvm.Bereich, p_pvm.Ausrichtung)
                 For index As Integer = 0 To Math.Min(1, moduleOberhalb.Count - 1)
                     If TypeOf moduleOberhalb(index) Is PVModulTRICF Then
                         Dim nachbarModul = CType(moduleOberhalb(index), PVModulTRICF)
                         nachbarModul.Bereich = BasisGestellZenlalio.Bereich.Rand
-                        setzeBereich(PositionOriginalRandBereich, nachbarModul.Bereich, nachbarModul.Ausrichtung)
+                        setzeDatenInUebersichtBereiche(PositionOriginalRandBereich, nachbarModul.Bereich, nachbarModul.Ausrichtung)
                     End If
                 Next
             End If
