@@ -116,8 +116,8 @@ Namespace LANDANEX.Modulfeld
                 ' give 4.6 / 1.2 + 1 = 4.83, which rounds up to 5.
                 Dim anz As Integer = CInt(Math.Ceiling(Math.Max((laenge - 2 * ueberstand) / maxAbstand + 1, 2)))
 
-                Dim abstandLinks As Double = Math.Abs(Me.Roofelemente.DachLinks / 10 - zr.Left) / 100
-                Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.DachRechts / 10 - zr.Right) / 100
+                Dim abstandLinks As Double = Math.Abs(Me.Roofelemente.RoofLeft_mm / 10 - zr.Left) / 100
+                Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.Roofright_mm / 10 - zr.Right) / 100
 
                 ''< nahe am Dachrand werden zusätzliche Befestigungspunkte gesetzt
                 If abstandLinks <= Me.MinRandabstand OrElse abstandRechts <= Me.MinRandabstand Then

@@ -100,7 +100,7 @@ Partial Public Class EinlegesystemZweilagig
                 Dim neueSeg2Kon As Dachkonstruktion
                 ' Each group has at least one module, so kp(0) always exists. Its edge flags stand
                 ' for the whole group.
-                If Not kp(0).isLeftmodul Then
+                If Not (Not kp(0).hatLinkenNachbar) Then
                     ' Dachkonstruktion an der linken Seite finden
                     neueSeg1Kon = getDachkonstruktionLautPos(kp(0).Left_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg1Kon IsNot Nothing Then
@@ -122,7 +122,7 @@ Partial Public Class EinlegesystemZweilagig
                         Next
                     End If
                 End If
-                If Not kp(0).isRightModul Then
+                If Not (Not kp(0).hatRechtenNachbar) Then
                     ' Dachkonstruktion an der rechten Seite finden
                     neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
@@ -143,14 +143,14 @@ Partial Public Class EinlegesystemZweilagig
             ElseIf getHorizontal AndAlso Not getSegment Then
                 ' Without segments the horizontal field does not lengthen rails. The base rails at
                 ' the module edge are freed instead.
-                If Not kp(0).isLeftmodul Then
+                If Not (Not kp(0).hatLinkenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Left_cm, kp)
                 End If
-                If Not kp(0).isRightModul Then
+                If Not (Not kp(0).hatRechtenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
                 End If
             ElseIf Not getHorizontal AndAlso Not getSegment Then
-                If Not kp(0).isTopModul Then
+                If Not (Not kp(0).hatOberenNachbar) Then
                     Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Top_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     'Schienen verlängern
                     If neueSeg1Kon IsNot Nothing Then
@@ -166,7 +166,7 @@ Partial Public Class EinlegesystemZweilagig
                         Next
                     End If
                 End If
-                If Not kp(0).isBottomModul Then
+                If Not (Not kp(0).hatUnterenNachbar) Then
                     Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
@@ -181,10 +181,10 @@ Partial Public Class EinlegesystemZweilagig
                     End If
                 End If
             ElseIf Not getHorizontal AndAlso getSegment Then
-                If Not kp(0).isTopModul Then
+                If Not (Not kp(0).hatOberenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Top_cm, kp)
                 End If
-                If Not kp(0).isBottomModul Then
+                If Not (Not kp(0).hatUnterenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
                 End If
 

@@ -193,7 +193,7 @@ Partial Public Class KlemmenZweilagig
                 ' A vertical support is kept only if half its width reaches the minimum and twice
                 ' its height stays within the maximum. For example, a width of 20 cm is compared
                 ' as 10 cm against MinimaleBreiteDK_m * 100.
-                If CDbl(DachKonstruktion.Width_cm / 2D) >= MinimaleBreiteDK_m * 100 AndAlso MaximaleBreiteDK_m * 100 >= CDbl(DachKonstruktion.Height_cm * 2D) AndAlso DachKonstruktion.IstVertikal Then
+                If CDbl(DachKonstruktion.DachkonstruktionsSize_cm.Width / 2D) >= MinimaleBreiteDK_m * 100 AndAlso MaximaleBreiteDK_m * 100 >= CDbl(DachKonstruktion.DachkonstruktionsSize_cm.Height * 2D) AndAlso DachKonstruktion.IstVertikal Then
                     ShapesAktuelleKonstruktion.Add(DachKonstruktion)
                 End If
 
@@ -201,7 +201,7 @@ Partial Public Class KlemmenZweilagig
 
                 ' A horizontal support is kept only if its length reaches the minimum length and
                 ' its width stays within the maximum length.
-                If CDbl(DachKonstruktion.Laenge_cm(True) / 1D) >= MinimaleLaengeDK_m * 100 AndAlso MaximaleLaengeDK_m * 100 >= CDbl(DachKonstruktion.Breite_cm(True) * 1D) AndAlso DachKonstruktion.IstHorizontal Then
+                If CDbl(DachKonstruktion.DachkonstruktionsSize_cm.Width / 1D) >= MinimaleLaengeDK_m * 100 AndAlso MaximaleLaengeDK_m * 100 >= CDbl(DachKonstruktion.DachkonstruktionsSize_cm.Height * 1D) AndAlso DachKonstruktion.IstHorizontal Then
                     ShapesAktuelleKonstruktion.Add(DachKonstruktion)
                 End If
 

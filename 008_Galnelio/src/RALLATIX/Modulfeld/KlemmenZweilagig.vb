@@ -136,7 +136,7 @@ Namespace RALLATIX.Modulfeld
             ' throws, _ModulFeld stays Nothing and is passed on as Nothing.
             If listeVerlaengern IsNot Nothing AndAlso listeVerlaengern.Count > 0 Then
                 Dim indexModulFeld As Integer = -1
-                indexModulFeld = RoofElemente.getModulFeldIndex(listeVerlaengern(0).ID)
+                indexModulFeld = RoofElemente.getModulFeldID(listeVerlaengern(0).ID)
                 Try
                     _ModulFeld = DirectCast(RoofElemente, RoofElemente).ListeModulFelder(indexModulFeld)
                 Catch ex As Exception

@@ -85,10 +85,10 @@ Namespace Welvotia.Modulfeld
                 ' Every module without a left or right neighbour adds one profile. Three adjacent
                 ' modules need 2, and a lone module needs 2 by itself.
                 For Each module_ In PvModule
-                    If Not module_.HatNachbarLinks Then
+                    If Not module_.hatLinkenNachbar Then
                         nummAnzahlRandprofilePV = nummAnzahlRandprofilePV + 1
                     End If
-                    If Not module_.HatNachbarRechts Then
+                    If Not module_.hatRechtenNachbar Then
                         nummAnzahlRandprofilePV = nummAnzahlRandprofilePV + 1
                     End If
                 Next

@@ -40,7 +40,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                 _GeneratorEinheit.ModulfeldDaten = _ModulfeldDatenGenerator
 
                 Dim _IteratorSpalte As Integer = 0
-                For Each _Modul In (From _ItemModule In _GeneratorEinheit.PV_Module Order By _ItemModule.Bounds.X)
+                For Each _Modul In (From _ItemModule In _GeneratorEinheit.PV_Module Order By _ItemModule.Left_cm)
                     ' Column indices assume two modules per unit and run right to left inside a
                     ' unit. The leftmost module by X gets (g+1)*2 and the next gets (g+1)*2-1. For
                     ' example, the third unit in a row (g = 2) gives its modules columns 6 and 5,

@@ -24,7 +24,7 @@ Namespace Zenlalio.Modulfeld
             For Each pvs In p.Values
                 ' Only entries with Ist_Modul count here, so a group of one module plus non-module
                 ' entries is still kept whole.
-                Dim cnt As Integer = (From pv In pvs Where pv.Ist_Modul).Count
+                Dim cnt As Integer = (From pv In pvs Where Not pv.IstPlatzhalter).Count
                 If cnt <= 1 Then
                     Dim mrh As New ModulReihe(pvs)
                     If Not ModulReihenVonOben.ContainsKey(mrh.Y_Oben_mm) Then
@@ -80,7 +80,7 @@ Namespace Zenlalio.Modulfeld
             Dim p As Dictionary(Of Single, List(Of PVModul)) = (From pv In PvModule Order By pv.Left_cm * 10 Group By X_Links_mm = pv.Left_cm * 10 Into g = Group Order By X_Links_mm Select X_Links_mm, g).ToDictionary(Function(z) z.X_Links_mm, Function(z) z.g.ToList)
 
             For Each pvs In p.Values
-                Dim cnt As Integer = (From pv In pvs Where pv.Ist_Modul).Count
+                Dim cnt As Integer = (From pv In pvs Where Not pv.IstPlatzhalter).Count
                 If cnt <= 1 Then
                     Dim msp As New ModulSpalte(pvs)
                     If Not ModulSpaltenVonLinks.ContainsKey(msp.X_Links_mm) Then

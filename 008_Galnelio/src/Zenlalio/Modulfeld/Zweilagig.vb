@@ -210,7 +210,7 @@ Partial Public Class Zweilagig
         If (listVorhandeneKonsolenJaa IsNot Nothing) Then
             If (listVorhandeneKonsolenJaa.Count > 0) Then
                 intRef = -1
-                intRef = Me.RoofElemente.getIndexModulFeldVonModul(listVorhandeneKonsolenJaa(0).ModulID)
+                intRef = Me.RoofElemente.getModulFeldID(listVorhandeneKonsolenJaa(0).ModulID)
 
                 ' If the module field cannot be found, the error is swallowed and mf stays
                 ' Nothing. The correction then runs without a module field.

@@ -223,7 +223,7 @@ Partial Public Class Zweilagig
         ' throws. That Nothing is passed on to the overhang correction.
         If neueModule IsNot Nothing AndAlso neueModule.Count > 0 Then
             indexModulfeld = -1
-            indexModulfeld = Roofelemente.getIndexModulfeld(neueModule(0).ID)
+            indexModulfeld = Roofelemente.getModulFeldID(neueModule(0).ID)
             Try
                 modulFeld = Roofelemente.ListeModulFelder(indexModulfeld)
             Catch ex As Exception

@@ -48,8 +48,8 @@ Partial Public Class SewafixEinlegeSystemHorizontal
             Dim anzSchienen As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * einhalteLaenge) / abstand + 1, 2)))
             ' Roof edges are scaled by 1/10 into rail coordinates, then by 1/100 into the unit of
             ' Randabstand.
-            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Right_cm) / 100
-            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Bottom_cm) / 100
+            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.Roofright_mm / 10 - schiene.Right_cm) / 100
+            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RoofBottom_mm / 10 - schiene.Bottom_cm) / 100
 
             If abstandRechts <= Me.Randabstand OrElse abstandUnten <= Me.Randabstand Then
                 ' Ten percent more points, rounded up, e.g. 5 becomes 6.

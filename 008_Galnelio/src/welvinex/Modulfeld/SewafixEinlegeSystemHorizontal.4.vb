@@ -48,9 +48,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                             For Each kw In getModultraegerUnterModul(mdl)
                                 ' Math.Abs keeps the extension non-negative whichever side of the
                                 ' module the structure end lies on.
-                                Dim kw_vers_cm As Single = Math.Abs(mdl.Left_cm - dk.Ende_cm)
+                                Dim kw_vers_cm As Single = Math.Abs(mdl.Left_cm - CSng(dk.right_cm))
                                 ' Moving X left and widening by the same amount keeps the right
-                                ' end fixed. Example: Left_cm 200 and dk.Ende_cm 180 give 20, so X
+                                ' end fixed. Example: Left_cm 200 and dk.right_cm 180 give 20, so X
                                 ' drops by 20 and the width grows by 20.
                                 kw.positionInCM = New Drawing.PointF(kw.positionInCM.X - kw_vers_cm, kw.positionInCM.Y)
                                 kw.RailSize = New Drawing.SizeF(kw.RailSize.Width + kw_vers_cm, kw.RailSize.Height)
@@ -68,8 +68,8 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                         For Each mdl In teilFeld
                             For Each kw In getModultraegerUnterModul(mdl)
                                 ' Only the width grows here, so the left end stays put and the
-                                ' rail reaches right toward dk.Start_cm.
-                                Dim kw_vers_cm As Single = Math.Abs(mdl.Right_cm - dk.Start_cm)
+                                ' rail reaches right toward dk.left_cm.
+                                Dim kw_vers_cm As Single = Math.Abs(mdl.Right_cm - CSng(dk.left_cm))
                                 kw.RailSize = New Drawing.SizeF(kw.RailSize.Width + kw_vers_cm, kw.RailSize.Height)
                             Next
                         Next

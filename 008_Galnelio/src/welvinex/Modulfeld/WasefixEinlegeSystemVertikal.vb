@@ -158,14 +158,14 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 If DachKonstruktionenAusrichtungVertikal Then
                     ' Sizes are in cm and limits in m, hence * 100; the +1 and -1 give 1 cm
                     ' tolerance, e.g. a width of 199 cm passes a 2.0 m minimum.
-                    If Not (CDbl(Dk.BreiteGedreht + 1) >= MinimaleBreiteDkVertikal_m * 100) Then Continue For
-                    If Not (MaximaleLaengeDkVertikal_m * 100 >= CDbl(Dk.LaengeGedreht - 1)) Then Continue For
+                    If Not (CDbl(Dk.DachkonstruktionsSize_cm.Width + 1) >= MinimaleBreiteDkVertikal_m * 100) Then Continue For
+                    If Not (MaximaleLaengeDkVertikal_m * 100 >= CDbl(Dk.DachkonstruktionsSize_cm.Height - 1)) Then Continue For
                     ' Rotated checks are used when the constructions run vertically, the plain
                     ' ones otherwise.
                     If Not Dk.IstGedrehtInnerhalbDachfläche Then Continue For
                 Else
-                    If Not (CDbl(Dk.Breite(True) + 1) >= MinimaleBreiteDk_m * 100) Then Continue For
-                    If Not (MaximaleLaengeDk_m * 100 >= CDbl(Dk.Laenge(True) - 1)) Then Continue For
+                    If Not (CDbl(Dk.DachkonstruktionsSize_cm.Height + 1) >= MinimaleBreiteDk_m * 100) Then Continue For
+                    If Not (MaximaleLaengeDk_m * 100 >= CDbl(Dk.DachkonstruktionsSize_cm.Width - 1)) Then Continue For
                     'Wenn die Dachkonstruktion ausserhalb der Dachfläche liegt
                     If Not Dk.IstInnerhalbAnzuzeigenderDachfläche Then Continue For
                 End If
@@ -221,12 +221,12 @@ Partial Public Class WasefixEinlegeSystemVertikal
                     ' Unlike the filter in setzeGrundSchienen, both limits are widened by
                     ' MaxVerschiebungAufDk_cm, e.g. a 2.0 m minimum with 10 cm shift accepts a
                     ' width of 189 cm (189 + 1 >= 190).
-                    If Not (CDbl(dk.BreiteGedreht + 1) >= Me.MinimaleBreiteDkVertikal_m * 100 - Me.MaxVerschiebungAufDk_cm) Then Continue For
-                    If Not (Me.MaximaleLaengeDkVertikal_m * 100 + Me.MaxVerschiebungAufDk_cm >= CDbl(dk.LaengeGedreht - 1)) Then Continue For
+                    If Not (CDbl(dk.DachkonstruktionsSize_cm.Width + 1) >= Me.MinimaleBreiteDkVertikal_m * 100 - Me.MaxVerschiebungAufDk_cm) Then Continue For
+                    If Not (Me.MaximaleLaengeDkVertikal_m * 100 + Me.MaxVerschiebungAufDk_cm >= CDbl(dk.DachkonstruktionsSize_cm.Height - 1)) Then Continue For
                     If Not dk.IstGedrehtInnerhalbDachfläche Then Continue For
                 Else
-                    If Not (CDbl(dk.Breite(True) + 1) >= Me.MinimaleBreiteDk_m * 100 - Me.MaxVerschiebungAufDk_cm) Then Continue For
-                    If Not (Me.MaximaleLaengeDk_m * 100 + Me.MaxVerschiebungAufDk_cm >= CDbl(dk.Laenge(True) - 1)) Then Continue For
+                    If Not (CDbl(dk.DachkonstruktionsSize_cm.Height + 1) >= Me.MinimaleBreiteDk_m * 100 - Me.MaxVerschiebungAufDk_cm) Then Continue For
+                    If Not (Me.MaximaleLaengeDk_m * 100 + Me.MaxVerschiebungAufDk_cm >= CDbl(dk.DachkonstruktionsSize_cm.Width - 1)) Then Continue For
                     If Not dk.IstInnerhalbAnzuzeigenderDachfläche Then Continue For
                 End If
                 ModulReihen.Add(dk)
