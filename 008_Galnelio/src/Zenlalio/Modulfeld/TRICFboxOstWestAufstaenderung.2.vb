@@ -138,12 +138,12 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                         If ModuleMitSeltsamerLage.Value.Count >= 2 Then
                             Dim modul As Zenlalio.Dachzeichnung.Controls.PVModulTRICF = FindeModulWelchesMehrAufStuezteLiegt(ModuleMitSeltsamerLage.Value.OrderBy(Function(x) x.y_mm).ToList, aktuelleStuetze)
                             If modul IsNot Nothing Then
-                                modul.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                                modul.Stuetze = aktuelleStuetze
                                 testmodulsetzen(modul)
                             End If
                         Else
                             For Each M In ModuleMitSeltsamerLage.Value
-                                M.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                                M.Stuetze = aktuelleStuetze
                                 testmodulsetzen(M)
                                 ' Only the first module in the group gets this support.
                                 Exit For
@@ -155,14 +155,14 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
                 ElseIf ModuleDieAufLocalstreckeLiegen.ContainsKey(BasisGestellZenlalio.Bereich.Eck) Then
                     For Each modul In ModuleDieAufLocalstreckeLiegen(BasisGestellZenlalio.Bereich.Eck)
-                        modul.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                        modul.Stuetze = aktuelleStuetze
                         testmodulsetzen(modul)
                         Exit For
                     Next
 
                 ElseIf ModuleDieAufLocalstreckeLiegen.ContainsKey(BasisGestellZenlalio.Bereich.Rand) Then
                     For Each Modul In ModuleDieAufLocalstreckeLiegen(BasisGestellZenlalio.Bereich.Rand)
-                        Modul.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                        Modul.Stuetze = aktuelleStuetze
                         testmodulsetzen(Modul)
                         Exit For
                     Next
@@ -173,12 +173,12 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                         StoerModul = modul
                         Exit For
                     Next
-                    StoerModul.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                    StoerModul.Stuetze = aktuelleStuetze
                     testmodulsetzen(StoerModul)
 
                 Else
                     For Each modul In ModuleDieAufLocalstreckeLiegen(BasisGestellZenlalio.Bereich.Normal)
-                        modul.RelativerAbstandVonLinks_mm = aktuelleStuetze
+                        modul.Stuetze = aktuelleStuetze
                         testmodulsetzen(modul)
                         Exit For
                     Next

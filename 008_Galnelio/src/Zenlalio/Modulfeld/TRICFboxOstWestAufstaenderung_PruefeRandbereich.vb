@@ -16,7 +16,7 @@ Namespace Zenlalio.Modulfeld
 			Dim IndexPunkt As New Point(p_Modulfeldaten.IndexSpalte, p_Modulfeldaten.IndexReihe)
 
 			' Corner and edge modules are left as they are and nothing is marked.
-			If p_pvm.BereichsZuordnung = BasisGestellZenlalio.Bereich.Eck OrElse p_pvm.BereichsZuordnung = BasisGestellZenlalio.Bereich.Rand Then
+			If p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck OrElse p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand Then
 				ergebnis = False
 
 				'Oben links
@@ -40,7 +40,7 @@ Namespace Zenlalio.Modulfeld
 						' shorter.
 						Dim ModulListe As List(Of PVModulTRICF) = ObenLinksModule(ObersteReihen(i)).OrderBy(Function(x) CSng(x.Left)).Take(3).Select(Function(x) x).ToList
 						For Each modul As PVModulTRICF In ModulListe
-							modul.setzeBereichsZuordnung(BasisGestellZenlalio.Bereich.Rand)
+							modul.Bereich = BasisGestellZenlalio.Bereich.Rand
 						Next
 					Next
 
@@ -59,7 +59,7 @@ Namespace Zenlalio.Modulfeld
 						' The descending order picks the three rightmost modules.
 						Dim ModulListe As List(Of PVModulTRICF) = ObenRechtsModule(ObersteReihen(i)).OrderByDescending(Function(x) CSng(x.Left)).Take(3).Select(Function(x) x).ToList
 						For Each modul As PVModulTRICF In ModulListe
-							modul.setzeBereichsZuordnung(BasisGestellZenlalio.Bereich.Rand)
+							modul.Bereich = BasisGestellZenlalio.Bereich.Rand
 						Next
 					Next
 
@@ -78,7 +78,7 @@ Namespace Zenlalio.Modulfeld
 					For i As Integer = 0 To UntersteReihen.Count - 1
 						Dim ModulListe As List(Of PVModulTRICF) = UntenLinksModule(UntersteReihen(i)).OrderBy(Function(x) CSng(x.Left)).Take(3).Select(Function(x) x).ToList
 						For Each modul As PVModulTRICF In ModulListe
-							modul.setzeBereichsZuordnung(BasisGestellZenlalio.Bereich.Rand)
+							modul.Bereich = BasisGestellZenlalio.Bereich.Rand
 						Next
 					Next
 
@@ -96,7 +96,7 @@ Namespace Zenlalio.Modulfeld
 					For i As Integer = 0 To UntersteReihen.Count - 1
 						Dim ModulListe As List(Of PVModulTRICF) = UntenRechtsModule(UntersteReihen(i)).OrderByDescending(Function(x) CSng(x.Left)).Take(3).Select(Function(x) x).ToList
 						For Each modul As PVModulTRICF In ModulListe
-							modul.setzeBereichsZuordnung(BasisGestellZenlalio.Bereich.Rand)
+							modul.Bereich = BasisGestellZenlalio.Bereich.Rand
 						Next
 					Next
 

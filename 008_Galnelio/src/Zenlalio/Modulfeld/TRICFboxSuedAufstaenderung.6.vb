@@ -109,7 +109,7 @@ Namespace Zenlalio.Modulfeld
                   If Modul.StatusAbstandOben = EnumStatusAbstaende.Groesser5Meter Then
 
                     'Gesonderten Bereich nach rechts vermerken
-                    If Modul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not Modul.IstGesondertVermerkt Then
+                    If Modul.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not Modul.IstGesondertBehandelt Then
                       Dim BereichReihe As Double = Modul.ReihenPosition
                       Dim BereichStart As Double = Modul.SpaltenPosition
                       Dim BereichEnde As Double = Modul.PositionX
@@ -132,7 +132,7 @@ Namespace Zenlalio.Modulfeld
                     End If
 
                     'Gesonderten Bereich nach links vermerken
-                    If Modul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not Modul.IstGesondertVermerkt Then
+                    If Modul.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not Modul.IstGesondertBehandelt Then
                       Dim BereichLinksReihe As Double = Modul.ReihenPosition
                       Dim BereichLinksStart As Double = Modul.SpaltenPosition
                       Dim BereichLinksEnde As Double = Modul.PositionX
@@ -152,7 +152,7 @@ Namespace Zenlalio.Modulfeld
                       GesonderteBereiche.Add(GesondertenBereichVermerken(GesonderteBereiche, BereichLinksReihe, BereichLinksStart, BereichLinksEnde, False, True))
                     End If
 
-                    If Modul.StatusAbstandRechts < 4 AndAlso Modul.StatusAbstandLinks < 4 AndAlso Not Modul.IstGesondertVermerkt Then
+                    If Modul.StatusAbstandRechts < 4 AndAlso Modul.StatusAbstandLinks < 4 AndAlso Not Modul.IstGesondertBehandelt Then
                       Modul.Bereich = BasisGestellZenlalio.Bereich.Stoer
                     End If
 

@@ -63,17 +63,17 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                     ' Checked in the order corner, edge, disturbed, so the first match wins. A
                     ' module in none of the three keeps its current grundBereich.
                     If gelberEckbereich.ContainsKey(BasisInfoFuerBereichsloopSpeichern.IndexReihe) AndAlso gelberEckbereich(BasisInfoFuerBereichsloopSpeichern.IndexReihe).Contains(BasisInfoFuerBereichsloopSpeichern.IndexSpalte) Then
-                        pvModul.grundBereich = BasisGestellZenlalio.Bereich.Eck
+                        pvModul.Bereich = BasisGestellZenlalio.Bereich.Eck
                     ElseIf blauerRandbereich.ContainsKey(BasisInfoFuerBereichsloopSpeichern.IndexReihe) AndAlso blauerRandbereich(BasisInfoFuerBereichsloopSpeichern.IndexReihe).Contains(BasisInfoFuerBereichsloopSpeichern.IndexSpalte) Then
-                        pvModul.grundBereich = BasisGestellZenlalio.Bereich.Rand
+                        pvModul.Bereich = BasisGestellZenlalio.Bereich.Rand
                     ElseIf roterRandbereich.ContainsKey(BasisInfoFuerBereichsloopSpeichern.IndexReihe) AndAlso roterRandbereich(BasisInfoFuerBereichsloopSpeichern.IndexReihe).Contains(BasisInfoFuerBereichsloopSpeichern.IndexSpalte) Then
-                        pvModul.grundBereich = BasisGestellZenlalio.Bereich.Stoer
+                        pvModul.Bereich = BasisGestellZenlalio.Bereich.Stoer
                     End If
 
                     ' X takes the position within the column and Y takes the column index, in line
                     ' with the fields above.
                     pointModulgrenze = New Point(BasisInfoFuerBereichsloopSpeichern.IndexSpalte, BasisInfoFuerBereichsloopSpeichern.IndexReihe)
-                    merkeModulbereich(pointModulgrenze, pvModul.grundBereich, pvModul.Top)
+                    merkeModulbereich(pointModulgrenze, pvModul.Bereich, pvModul.Top)
                 End If
             Next
         Next
@@ -191,10 +191,10 @@ Partial Public Class TRICFduoOstWestAufstaenderung
             Dim pvModulRand As PVModulTRICF = CType(getModulAnPosition(randModul.Spalte, randModul.Reihe), PVModulTRICF)
             ' Moves one step up: Normal becomes Stoer and Stoer becomes Rand. Eck and Rand stay as
             ' they are.
-            If pvModulRand.grundBereich = BasisGestellZenlalio.Bereich.Normal Then
-                pvModulRand.grundBereich = BasisGestellZenlalio.Bereich.Stoer
-            ElseIf pvModulRand.grundBereich = BasisGestellZenlalio.Bereich.Stoer Then
-                pvModulRand.grundBereich = BasisGestellZenlalio.Bereich.Rand
+            If pvModulRand.Bereich = BasisGestellZenlalio.Bereich.Normal Then
+                pvModulRand.Bereich = BasisGestellZenlalio.Bereich.Stoer
+            ElseIf pvModulRand.Bereich = BasisGestellZenlalio.Bereich.Stoer Then
+                pvModulRand.Bereich = BasisGestellZenlalio.Bereich.Rand
             End If
         Next
     End Sub

@@ -127,7 +127,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                 End If
 
                                 If pvmTRICF.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
-                                    If pvmTRICF.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
+                                    If pvmTRICF.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstGesondertBehandelt Then
                                         oben = pvmTRICF.Top_cm * 10
                                         links = pvmTRICF.Left_cm * 10
                                         rechts = pvmTRICF.Right_cm * 10
@@ -152,7 +152,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                         rplus.Add(GesondertenBereichVermerken(rplus, oben, links, rechts, True, False))
                                     End If
 
-                                    If pvmTRICF.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstAusnahme Then
+                                    If pvmTRICF.StatusAbstandLinks = EnumStatusAbstaende.Groesser5Meter AndAlso Not pvmTRICF.IstGesondertBehandelt Then
                                         oben2 = pvmTRICF.Top_cm * 10
                                         links2 = pvmTRICF.Left_cm * 10
                                         rechts2 = pvmTRICF.Right_cm * 10
@@ -175,7 +175,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                     ' Compares the underlying enum values, so this test depends on
                                     ' the declaration order of EnumStatusAbstaende. When it holds,
                                     ' it overrides an Eck set above.
-                                    If CInt(pvmTRICF.StatusAbstandRechts) < 4 AndAlso CInt(pvmTRICF.StatusAbstandLinks) < 4 AndAlso Not pvmTRICF.IstAusnahme Then
+                                    If CInt(pvmTRICF.StatusAbstandRechts) < 4 AndAlso CInt(pvmTRICF.StatusAbstandLinks) < 4 AndAlso Not pvmTRICF.IstGesondertBehandelt Then
                                         pvmTRICF.Bereich = Bereich.Stoer
                                     End If
                                 ElseIf pvmTRICF.StatusAbstandRechts = EnumStatusAbstaende.Groesser5Meter Then
