@@ -231,22 +231,22 @@ Namespace LANDANEX.Modulfeld
         ''' </summary>
         Private Sub testBoenstaudruck_kNproqm()
 
-            Dim Beanspruchungsnormenmapper_DIN_EN1991_1_4_DE As Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE = New Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_3, Galnelio.Standort.Typ.Windlastzone.WLZ_DE_2, 541, 5, 50, 1, 0)
+            Dim Beanspruchungsnormenmapper_DIN_EN1991_1_4_DE As Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE = New Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_3, Nothing), New Galnelio.Standort.Typ.Windlastzonen(Galnelio.Standort.Typ.Windlastzone.WLZ_DE_2), 541, 5, 50, 1, 0)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_DIN_EN1991_1_4_DE.Boenstaudruck_kNproqm)
 
-            Dim Beanspruchungsnormenmapper_OENORM_EN_1991_1_4_A As Renvotro.Gestellsystem.WindlastBerechnungen.OENORM_EN_1991_1_4_A = New Renvotro.Gestellsystem.WindlastBerechnungen.OENORM_EN_1991_1_4_A(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_3, 1, 196, 5, 50, 0, "", 0)
+            Dim Beanspruchungsnormenmapper_OENORM_EN_1991_1_4_A As Renvotro.Gestellsystem.WindlastBerechnungen.OENORM_EN_1991_1_4_A = New Renvotro.Gestellsystem.WindlastBerechnungen.OENORM_EN_1991_1_4_A(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_3, Nothing), 1, 196, 5, 50, 0, "", 0)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_OENORM_EN_1991_1_4_A.Boenstaudruck_kNproqm)
 
-            Dim Beanspruchungsnormenmapper_SIA_261_CH As Renvotro.Gestellsystem.WindlastBerechnungen.SIA_261_CH = New Renvotro.Gestellsystem.WindlastBerechnungen.SIA_261_CH(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_3, 1, 0, 5, 50, 0.9)
+            Dim Beanspruchungsnormenmapper_SIA_261_CH As Renvotro.Gestellsystem.WindlastBerechnungen.SIA_261_CH = New Renvotro.Gestellsystem.WindlastBerechnungen.SIA_261_CH(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_3, Nothing), 1, 0, 5, 50, 0.9)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_SIA_261_CH.Boenstaudruck_kNproqm)
 
-            Dim Beanspruchungsnormenmapper_PN_EN_1991_1_4_PL As Renvotro.Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL = New Renvotro.Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_2, 0, 525, 5, 50, 1, 25)
+            Dim Beanspruchungsnormenmapper_PN_EN_1991_1_4_PL As Renvotro.Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL = New Renvotro.Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_2, Nothing), 0, 525, 5, 50, 1, 25)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_PN_EN_1991_1_4_PL.Boenstaudruck_kNproqm)
 
-            Dim Beanspruchungsnormenmapper_DS_EN_1991_1_4_DK As Renvotro.Gestellsystem.WindlastBerechnungen.DS_EN_1991_1_4_DK = New Renvotro.Gestellsystem.WindlastBerechnungen.DS_EN_1991_1_4_DK(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_1, 1, 0, 5, 50, 1, 16.7, 0)
+            Dim Beanspruchungsnormenmapper_DS_EN_1991_1_4_DK As Renvotro.Gestellsystem.WindlastBerechnungen.DS_EN_1991_1_4_DK = New Renvotro.Gestellsystem.WindlastBerechnungen.DS_EN_1991_1_4_DK(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_1, Nothing), 1, 0, 5, 50, 1, 16.7, 0)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_DS_EN_1991_1_4_DK.Boenstaudruck_kNproqm)
 
-            Dim Beanspruchungsnormenmapper_BS_EN_1991_1_4_GB As Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB = New Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_2, 1, 0, 5, 50, 1, 25, False, 2.4, 1, 1, 1, 1, 1, 0)
+            Dim Beanspruchungsnormenmapper_BS_EN_1991_1_4_GB As Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB = New Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB(New Galnelio.Standort.Typ.Gelaendekategorien(Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_2, Nothing), 1, 0, 5, 50, 1, 25, False, 2.4, 1, 1, 1, 1, 1, 0)
             System.Diagnostics.Debug.Print("" & Beanspruchungsnormenmapper_BS_EN_1991_1_4_GB.Boenstaudruck_kNproqm)
 
         End Sub

@@ -37,6 +37,14 @@ Namespace Zenlalio.Modulfeld
             Return New Single() {p_Einheit.Left_cm, p_Einheit.Right_cm}
         End Function
 
+
+        ''' <summary>
+        ''' True, wenn p_Wert zwischen p_Von und p_Bis liegt (beide Grenzen eingeschlossen).
+        ''' </summary>
+        Private Shared Function istZwischen(ByVal p_Von As Integer, ByVal p_Bis As Integer, ByVal p_Wert As Integer) As Boolean
+            Return p_Wert >= p_Von AndAlso p_Wert <= p_Bis
+        End Function
+
     End Class
 
 End Namespace

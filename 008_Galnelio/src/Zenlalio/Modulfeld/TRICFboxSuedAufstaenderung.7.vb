@@ -188,6 +188,14 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
 #End Region
 
+    ''' <summary>
+    ''' True, wenn p_Wert_cm zwischen p_Von_cm und p_Bis_cm liegt (beide Grenzen eingeschlossen): die
+    ''' Abstaende ueber 1 m bis einschliesslich 5 m (unter 100 cm ist schon vorher Kleiner1Meter).
+    ''' </summary>
+    Private Shared Function InBereich(ByVal p_Von_cm As Double, ByVal p_Bis_cm As Double, ByVal p_Wert_cm As Double) As Boolean
+        Return p_Wert_cm >= p_Von_cm AndAlso p_Wert_cm <= p_Bis_cm
+    End Function
+
 End Class
 
 

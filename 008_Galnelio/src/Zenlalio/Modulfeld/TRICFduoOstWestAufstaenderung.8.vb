@@ -61,7 +61,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                     roterRandbereich = getMatrixRoterRandbereichAlt(BasisInfoFuerBereichsloopSpeichern, gelberEckbereich, blauerRandbereich)
 
                     ' Checked in the order corner, edge, disturbed, so the first match wins. A
-                    ' module in none of the three keeps its current grundBereich.
+                    ' module in none of the three keeps its current Bereich.
                     If gelberEckbereich.ContainsKey(BasisInfoFuerBereichsloopSpeichern.IndexReihe) AndAlso gelberEckbereich(BasisInfoFuerBereichsloopSpeichern.IndexReihe).Contains(BasisInfoFuerBereichsloopSpeichern.IndexSpalte) Then
                         pvModul.Bereich = BasisGestellZenlalio.Bereich.Eck
                     ElseIf blauerRandbereich.ContainsKey(BasisInfoFuerBereichsloopSpeichern.IndexReihe) AndAlso blauerRandbereich(BasisInfoFuerBereichsloopSpeichern.IndexReihe).Contains(BasisInfoFuerBereichsloopSpeichern.IndexSpalte) Then
@@ -73,7 +73,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                     ' X takes the position within the column and Y takes the column index, in line
                     ' with the fields above.
                     pointModulgrenze = New Point(BasisInfoFuerBereichsloopSpeichern.IndexSpalte, BasisInfoFuerBereichsloopSpeichern.IndexReihe)
-                    merkeModulbereich(pointModulgrenze, pvModul.Bereich, pvModul.Top)
+                    setzeDatenInUebersichtBereiche(pointModulgrenze, pvModul.Bereich, pvModul.Top)
                 End If
             Next
         Next

@@ -144,7 +144,7 @@ Namespace Zenlalio.Modulfeld
 
                         ' X holds the 1-based column and Y the 1-based row.
                         position = New System.Drawing.Point(mindex.IndexSpalte, mindex.IndexReihe)
-                        merkeModulBereich(position, pvmTF.Bereich, pvmTF.MittelpunktX)
+                        setzeDatenInUebersichtBereiche(position, pvmTF.Bereich, pvmTF.MittelpunktX)
                     End If
 
                 Next
@@ -259,6 +259,14 @@ Namespace Zenlalio.Modulfeld
 
             Return rueckgabe
 
+        End Function
+
+        ''' <summary>
+        ''' True, wenn p_Wert zwischen p_Von und p_Bis liegt (beide Grenzen eingeschlossen), z.B. die
+        ''' Spalten 1 bis spalte von links.
+        ''' </summary>
+        Private Shared Function istZwischen(ByVal p_Von As Integer, ByVal p_Bis As Integer, ByVal p_Wert As Integer) As Boolean
+            Return p_Wert >= p_Von AndAlso p_Wert <= p_Bis
         End Function
 
     End Class
