@@ -11,54 +11,53 @@ Partial Public Class FlexOstWestAufstaenderung
     Private ReadOnly Property SicherheitsbeiwertVerschieben() As Double
         Get
             ' Sites outside Europe, and European countries not listed, use the British standard.
-            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.SicherheitWind
+            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertVerschieben
             Select Case g_projekt.Standort.Land
-                Case Laender.UK : Return Me.BS_EN_1991_1_4_GB.SicherheitWind
-                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.SicherheitWind
-                Case Laender.Oesterreich : Return Me.OENORM_EN_1991_1_4_A.SicherheitWind
-                Case Laender.Schweiz : Return Me.SIA_261_CH.SicherheitWind
-                Case Laender.Polen : Return Me.PN_EN_1991_1_4_PL.SicherheitWind
-                Case Laender.Daenemark : Return Me.DS_EN_1991_1_4_DK.SicherheitWind
-                Case Else : Return Me.BS_EN_1991_1_4_GB.SicherheitWind
+                Case Laender.UK : Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertVerschieben
+                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.SicherheitsbeiwertVerschieben
+                Case Laender.Oesterreich : Return Me.OENORM_EN_1991_1_4_A.SicherheitsbeiwertVerschieben
+                Case Laender.Schweiz : Return Me.SIA_261_CH.SicherheitsbeiwertVerschieben
+                Case Laender.Polen : Return Me.PN_EN_1991_1_4_PL.SicherheitsbeiwertVerschieben
+                Case Laender.Daenemark : Return Me.DS_EN_1991_1_4_DK.SicherheitsbeiwertVerschieben
+                Case Else : Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertVerschieben
             End Select
         End Get
     End Property
 
     Private ReadOnly Property SicherheitsStaendigeLast() As Double
         Get
-            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.SicherheitStaendig
+            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertStaendigeLasten
             Select Case g_projekt.Standort.Land
-                Case Laender.UK : Return Me.BS_EN_1991_1_4_GB.SicherheitStaendig
-                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.SicherheitStaendig
-                Case Laender.Oesterreich : Return Me.OENORM_EN_1991_1_4_A.SicherheitStaendig
-                Case Laender.Schweiz : Return Me.SIA_261_CH.SicherheitStaendig
-                Case Laender.Polen : Return Me.PN_EN_1991_1_4_PL.SicherheitStaendig
-                Case Laender.Daenemark : Return Me.DS_EN_1991_1_4_DK.SicherheitStaendig
-                Case Else : Return Me.BS_EN_1991_1_4_GB.SicherheitStaendig
+                Case Laender.UK : Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertStaendigeLasten
+                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.SicherheitsbeiwertStaendigeLasten
+                Case Laender.Oesterreich : Return Me.OENORM_EN_1991_1_4_A.SicherheitsbeiwertStaendigeLasten
+                Case Laender.Schweiz : Return Me.SIA_261_CH.SicherheitsbeiwertStaendigeLasten
+                Case Laender.Polen : Return Me.PN_EN_1991_1_4_PL.SicherheitsbeiwertStaendigeLasten
+                Case Laender.Daenemark : Return Me.DS_EN_1991_1_4_DK.SicherheitsbeiwertStaendigeLasten
+                Case Else : Return Me.BS_EN_1991_1_4_GB.SicherheitsbeiwertStaendigeLasten
             End Select
         End Get
     End Property
 
     ''' <summary>
-    ''' Gust pressure in kN/m². Each standard class names its result differently, so the member read
-    ''' differs per country.
+    ''' Gust pressure in kN/m² from the standard for the site's country.
     ''' </summary>
     Private ReadOnly Property Boenstaudruck_kNproqm() As Double
         Get
-            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.Winddruck
+            If g_projekt.Standort.Kontinent <> Kontinente.Europa Then Return Me.BS_EN_1991_1_4_GB.Boenstaudruck_kNproqm
             Select Case g_projekt.Standort.Land
                 Case Laender.UK
-                    Return Me.BS_EN_1991_1_4_GB.Winddruck
-                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.Boenstaudruck_qp_kNpm2
+                    Return Me.BS_EN_1991_1_4_GB.Boenstaudruck_kNproqm
+                Case Laender.Deutschland : Return Me.DIN_EN1991_1_4_DE.Boenstaudruck_kNproqm
                 Case Laender.Oesterreich
-                    Return Me.OENORM_EN_1991_1_4_A.Boenstaudruck_qp_kNpm2
+                    Return Me.OENORM_EN_1991_1_4_A.Boenstaudruck_kNproqm
                 Case Laender.Schweiz
-                    Return Me.SIA_261_CH.WinddruckBerechnen
+                    Return Me.SIA_261_CH.Boenstaudruck_kNproqm
                 Case Laender.Polen
-                    Return Me.PN_EN_1991_1_4_PL.WIND
+                    Return Me.PN_EN_1991_1_4_PL.Boenstaudruck_kNproqm
                 Case Laender.Daenemark
-                    Return Me.DS_EN_1991_1_4_DK.Boenstaudruck_qp_kNpm2
-                Case Else : Return Me.BS_EN_1991_1_4_GB.Winddruck
+                    Return Me.DS_EN_1991_1_4_DK.Boenstaudruck_kNproqm
+                Case Else : Return Me.BS_EN_1991_1_4_GB.Boenstaudruck_kNproqm
             End Select
         End Get
     End Property
