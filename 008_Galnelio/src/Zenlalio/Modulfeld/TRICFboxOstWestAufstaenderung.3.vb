@@ -264,7 +264,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     Private ReadOnly Property IstModulfeldGroesser10Mal10 As Boolean
         Get
             ' True as soon as either side reaches 10 m. Both sides need not.
-            If Me.Breite_m >= 10 OrElse Me.Hoehe_m >= 10 Then
+            If Me.MaximaleBreite_m >= 10 OrElse Me.MaximaleHoehe_m >= 10 Then
                 Return True
             End If
             Return False

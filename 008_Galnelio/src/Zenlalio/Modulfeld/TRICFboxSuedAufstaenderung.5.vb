@@ -134,7 +134,7 @@ Namespace Zenlalio.Modulfeld
 				' gives a window of ±2.
 				Dim MogelAbstand As Double = Gestellsystem.Toleranz_m * 100 + 1
 
-				If p_AusgangsPvModul.HatModulDarueber Then
+				If p_AusgangsPvModul.hatOberenNachbar Then
 
 					' ToDictionary throws if two modules in this row share a LinkeKante.
 					Dim PvModuleOben = (From p In PvModule
@@ -163,7 +163,7 @@ Namespace Zenlalio.Modulfeld
 
 				End If
 
-				If p_AusgangsPvModul.HatModulDarunter Then
+				If p_AusgangsPvModul.hatUnterenNachbar Then
 
 					Dim PvModuleUnten = (From p In PvModule
 										 Where p.Top_cm = p_AusgangsPvModul.Bottom_cm

@@ -233,7 +233,7 @@ Namespace Zenlalio.Modulfeld
 
             ' Uses the instance's own rails, columns and spacing. New rails are appended to
             ' Schienen.
-            setzeBodenschienen(Schienen, ModulSpaltenVonLinks, SchienenbreiteEindimensional_m, HorizontalAbstand_m, RoofElemente, skalierungsFaktor)
+            setzeBodenschienen(Schienen, ModulSpaltenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.HorizontalAbstand_m(ModulausrichtungHochkant), RoofElemente, skalierungsFaktor)
         End Sub
 
         ''' <summary>
@@ -291,7 +291,7 @@ Namespace Zenlalio.Modulfeld
                         ' Spans closer together than the vertical module gap are joined into one
                         ' rail. With VertikalAbstand_m = 0.02, the spans 0–1700 and 1720–3420
                         ' become 0–3420.
-                        If Math.Abs(actual.Start - ref.Ende) <= (Gestellsystem.VertikalAbstand_m) * 1000 Then
+                        If Math.Abs(actual.Start - ref.Ende) <= (Gestellsystem.VertikalAbstand_m(ModulausrichtungHochkant)) * 1000 Then
                             ref = New Strecke(ref.Start, actual.Ende)
                         Else
                             chkstrecken.Add(ref)
