@@ -87,8 +87,8 @@ Partial Public Class TritonOstWestAufstaenderung
         ' A new object per unit; the same object is handed to every module of that unit.
         Dim NewBallastModuleNeu = New PVscout.Gestellsystem.Renvotro.Ballastierung
         ' Halved and rounded to one decimal, so a computed 31.46 becomes 15.7 per entry.
-        NewBallastModuleNeu.Ballast = Math.Round(Ballast / 2, 1)
-        NewBallastModuleNeu.Farbe = getFarbeBereich(KeyMatrix)
+        NewBallastModuleNeu.Ballast_kg = Math.Round(Ballast / 2, 1)
+        NewBallastModuleNeu.KennzeichnungsFarbe = getFarbeBereich(KeyMatrix)
         For Each Module_i As List(Of PVModul) In GenEinheit.ZusammengehoerigeElemente
           For Each iModule In Module_i
             iModule.ElementBallast(NewBallastModuleNeu)

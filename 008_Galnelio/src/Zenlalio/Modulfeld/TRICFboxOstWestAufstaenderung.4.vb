@@ -81,7 +81,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 ballast.Beschreibung = Uebersetzer.getText("")
             End If
 
-            ballast.Farbe = c
+            ballast.KennzeichnungsFarbe = c
             stc.Ballastierung = ballast
 
         Next

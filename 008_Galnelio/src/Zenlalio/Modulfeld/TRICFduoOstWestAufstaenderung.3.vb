@@ -141,8 +141,8 @@ Namespace Zenlalio.Modulfeld
                     Gestellsystem.Aufstellwinkel
                     )
                 ' Round to two decimals also rounds halves to even.
-                bla.MaxWeightInKg = Round(anzahlBallastSetzen, 2)
-                bla.WegbeiwertCategory = category
+                bla.Ballast_kg = Round(anzahlBallastSetzen, 2)
+                bla.KennzeichnungsFarbe = category
                 bla.Bezeichnung = Translator.Translate("")
 
                 ' Each module gets its own new Ballastierung object, so no two modules share one.

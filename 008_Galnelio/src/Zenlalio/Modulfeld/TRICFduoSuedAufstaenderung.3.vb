@@ -25,7 +25,7 @@ Namespace Zenlalio.Modulfeld
 				Dim _ballast As Double = gibModulballast(Gestellsystem, _m.Bereich, Einreihig, DirectCast(Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Gebaeudehoehe / 1000.0, Gestellsystem.ModulUnterkante, Gestellsystem.DachneigungX, Gestellsystem.DachneigungY)
 				' Stored to two decimals, e.g. 12.3456 becomes 12.35; exact midpoints round to
 				' even.
-				_b.setzBeschwerungModuleKomplett(Math.Round(_ballast, 2))
+				_b.Ballast_kg = Math.Round(_ballast, 2)
 
 				Select Case _m.Bereich
 					Case BasisGestellZenlalio.Bereich.Normal
