@@ -179,6 +179,11 @@ Namespace LANDANEX.Modulfeld
             End Get
         End Property
 
+        ''' <summary>Ein leeres Modulfeld, wie es der Getter IModulfeld des Gestellsystems anlegt.</summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>
         ''' Fields are only created by the shared grouping function below.
         ''' </summary>

@@ -80,9 +80,9 @@ Partial Public Class KlemmenZweilagig
                     ' Overhanging systems run their rails along Y, so points advance in Y.
                     ' Otherwise they advance in X.
                     If Me.isUeberhaengendesMontagesystem Then
-                        punktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + minAbstM * 100 + i * punktAbstand_cm)
+                        punktLage = New PointF(leiste.positionInCM.X + leiste.RailSize.Width * 0.5, leiste.positionInCM.Y + minAbstM * 100 + i * punktAbstand_cm)
                     Else
-                        punktLage = New PointF(leiste.positionInCM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        punktLage = New PointF(leiste.positionInCM.X + minAbstM * 100 + i * punktAbstand_cm, leiste.positionInCM.Y + leiste.RailSize.Height * 0.5)
                     End If
 
                     Dim Befestigungspunkt As New RafterPoint(punktLage, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
@@ -98,9 +98,9 @@ Partial Public Class KlemmenZweilagig
                 Dim randPunktLage As PointF = Nothing
                 For j As Integer = 0 To anzahlPunkte - 1
                     If Me.isUeberhaengendesMontagesystem Then
-                        randPunktLage = New PointF(leiste.positionInCM.X + DatenZeichnung.RafterPoint_Hoehe * 0.5, leiste.positionInCM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
+                        randPunktLage = New PointF(leiste.positionInCM.X + leiste.RailSize.Width * 0.5, leiste.positionInCM.Y + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100)
                     Else
-                        randPunktLage = New PointF(leiste.positionInCM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.positionInCM.Y + DatenZeichnung.RafterPoint_Hoehe * 0.5)
+                        randPunktLage = New PointF(leiste.positionInCM.X + randAbstandMin * 100 / 2 + j * punktAbstand + versatz * 100, leiste.positionInCM.Y + leiste.RailSize.Height * 0.5)
                     End If
 
                     Dim randBefestigungspunkt As New RafterPoint(randPunktLage, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)

@@ -215,6 +215,11 @@ Public Class KlemmsystemEinlagigChronos
         End Get
     End Property
 
+    ''' <summary>Ein leeres Modulfeld, wie es der Getter IModulfeld des Gestellsystems anlegt.</summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Private Sub New(ByVal p_Module As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByVal p_Roofelemente As RoofElemente, ByVal p_DatenZeichnung As DatenDachzeichnung)
         MyBase.New(p_Module, p_Roofelemente, p_DatenZeichnung)
     End Sub

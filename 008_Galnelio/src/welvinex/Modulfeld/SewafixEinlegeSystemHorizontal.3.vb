@@ -68,12 +68,12 @@ Partial Public Class SewafixEinlegeSystemHorizontal
 
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
-                    ' Flat-roof rails run along Y, others along X. Points sit half a fixing width
+                    ' Flat-roof rails run along Y, others along X. Points sit half the rail width
                     ' across the rail.
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
                     Else
-                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
@@ -90,9 +90,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
                     Else
-                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)

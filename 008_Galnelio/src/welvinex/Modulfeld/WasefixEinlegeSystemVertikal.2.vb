@@ -79,9 +79,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Dim punkt As PointF = Nothing
                 For i As Integer = 0 To anzahl - 1
                     If SchienenVertikal Then
-                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 + i * abstandCm))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 + i * abstandCm))
                     Else
-                        punkt = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 + i * abstandCm), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 + i * abstandCm), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
                     Dim befestigung As New RafterPoint(punkt, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     befestigung.Visible = True
@@ -96,9 +96,9 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Dim punkt As PointF = Nothing
                 For j As Integer = 0 To anzahl - 1
                     If SchienenVertikal Then
-                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(schiene.positionInCM.Y + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100))
                     Else
-                        punkt = New PointF(CSng(schiene.positionInCM.X + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100), CSng(schiene.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                        punkt = New PointF(CSng(schiene.positionInCM.X + mindestAbstand * 100 / 2 + j * abstandY + versatz * 100), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
                     Dim befestigung As New RafterPoint(punkt, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                     befestigung.Visible = True
