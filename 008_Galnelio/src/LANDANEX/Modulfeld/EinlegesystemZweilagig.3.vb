@@ -15,18 +15,18 @@ Partial Public Class EinlegesystemZweilagig
         For Each grundschiene In GrundSchienen
             Dim BefestigungsMittel As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)
 
-            ' Only roof members whose segment flag matches the field's flag get fastening points.
-            If Not getSegment Then
-                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = False)
+            ' Only roof members running the same way as the field's roof members get fastening points.
+            If Not DachKonstruktionenAusrichtungVertikal Then
+                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.IstVertikal() = False)
             Else
-                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.getSegment = True)
+                BefestigungsMittel = Me.RoofElemente.GesamteDachkonstruktionAufDach.FindAll(Function(dk) dk.IstVertikal() = True)
             End If
 
             For Each konstruktion In BefestigungsMittel
 
                 Dim Befestigungshoehe As PointF = Nothing
                 Dim BefestigungsPunkt As RafterPoint
-                If Not getSegment Then
+                If Not DachKonstruktionenAusrichtungVertikal Then
                     'Grundschienenmitte
                     Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(Me.DatenZeichnung.getOverhang) * 0.5))
                 Else
@@ -95,14 +95,14 @@ Partial Public Class EinlegesystemZweilagig
 
         For Each kp In sortedListFehlerhafteModule.Values
 
-            If getHorizontal AndAlso getSegment Then
+            If getHorizontal AndAlso DachKonstruktionenAusrichtungVertikal Then
                 Dim neueSeg1Kon As Dachkonstruktion
                 Dim neueSeg2Kon As Dachkonstruktion
                 ' Each group has at least one module, so kp(0) always exists. Its edge flags stand
                 ' for the whole group.
                 If Not (Not kp(0).hatLinkenNachbar) Then
                     ' Dachkonstruktion an der linken Seite finden
-                    neueSeg1Kon = getDachkonstruktionLautPos(kp(0).Left_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    neueSeg1Kon = getDachkonstruktionLautPos(kp(0).Left_cm, True, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg1Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -124,7 +124,7 @@ Partial Public Class EinlegesystemZweilagig
                 End If
                 If Not (Not kp(0).hatRechtenNachbar) Then
                     ' Dachkonstruktion an der rechten Seite finden
-                    neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
@@ -140,7 +140,7 @@ Partial Public Class EinlegesystemZweilagig
 
                     End If
                 End If
-            ElseIf getHorizontal AndAlso Not getSegment Then
+            ElseIf getHorizontal AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 ' Without segments the horizontal field does not lengthen rails. The base rails at
                 ' the module edge are freed instead.
                 If Not (Not kp(0).hatLinkenNachbar) Then
@@ -149,9 +149,9 @@ Partial Public Class EinlegesystemZweilagig
                 If Not (Not kp(0).hatRechtenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
                 End If
-            ElseIf Not getHorizontal AndAlso Not getSegment Then
+            ElseIf Not getHorizontal AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 If Not (Not kp(0).hatOberenNachbar) Then
-                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Top_cm, True, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    Dim neueSeg1Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Top_cm, True, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     'Schienen verlängern
                     If neueSeg1Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg1Kon, kp)
@@ -167,7 +167,7 @@ Partial Public Class EinlegesystemZweilagig
                     End If
                 End If
                 If Not (Not kp(0).hatUnterenNachbar) Then
-                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, getSegment, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
 
@@ -180,7 +180,7 @@ Partial Public Class EinlegesystemZweilagig
                         Next
                     End If
                 End If
-            ElseIf Not getHorizontal AndAlso getSegment Then
+            ElseIf Not getHorizontal AndAlso DachKonstruktionenAusrichtungVertikal Then
                 If Not (Not kp(0).hatOberenNachbar) Then
                     setzeGrundTraegerSchienenFrei(kp(0).Top_cm, kp)
                 End If
