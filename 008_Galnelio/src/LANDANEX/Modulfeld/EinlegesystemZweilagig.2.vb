@@ -105,7 +105,7 @@ Namespace LANDANEX.Modulfeld
 
             ' If the hook count rounds to 0, the spacing becomes infinite and every base rail gets
             ' 2 points.
-            Dim abstand As Double = gesamtLaenge / CInt(Me.HakenProQm * Me.Modulflaeche)
+            Dim abstand As Double = gesamtLaenge / CInt(Me.HakenProQm * Me.GeneratorFlaeche_m2)
 
             For Each zr As Rail In GrundSchienen
                 Dim maxAbstand As Double = abstand

@@ -35,7 +35,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
         ' Target spacing is usable rail length over hook count, e.g. 10 m over CInt(20 m² × 2 per
         ' m²) = 40 gives 0.25 m. A zero count yields Infinity, which leaves each rail with 2
         ' points.
-        Dim maxAbstand As Double = laenge / CInt(Me.Modulflaeche * Me.getHakenProQmTheoretisch())
+        Dim maxAbstand As Double = laenge / CInt(Me.GeneratorFlaeche_m2 * Me.getHakenProQmTheoretisch())
 
         For Each schiene As Rail In Me.GrundSchienen
             Dim abstand As Double = maxAbstand
