@@ -136,7 +136,7 @@ Namespace Zenlalio.Modulfeld
                     Case PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
                 End Select
                 Dim anzahlBallastSetzen As Double = Gestellsystem.anzahlBallastSetzenProModul(
-                    modulgruppe.Bereich, Windzone, CType(Roofelemente, S.RoofElemente).parentRoof.Gebaeudehoehe / 1000,
+                    modulgruppe.Bereich, Gestellsystem.Windlastzone, CType(Roofelemente, S.RoofElemente).parentRoof.Gebaeudehoehe / 1000,
                     Gestellsystem.PoleDistance, Gestellsystem.Ballast_RandabstandNotwendigZuAeussersterStuetze,
                     Gestellsystem.Aufstellwinkel
                     )
