@@ -87,7 +87,7 @@ Namespace Zenlalio.Modulfeld
                         ge.Modulfelddaten = mdMx
 
                         Dim ModulRest As Integer = ge.PV_Module.Count - 1
-                        For Each pvmodul In ge.PV_Module.OrderBy(Function(pvm) pvm.Position.X)
+                        For Each pvmodul In ge.PV_Module.OrderBy(Function(pvm) pvm.Left_cm)
                             Dim md As New PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten
                             md.AnzahlModuleSenkrecht = PVgruppeMtx.Count
                             md.AnzahlModuleWaagrecht = PVgruppe2.Count * 2

@@ -163,8 +163,8 @@ Namespace Zenlalio.Modulfeld
             Dim _return As New SortedDictionary(Of Double, List(Of ModulReihe))
 
             Dim grp = (From mod1 In Me.PvModule
-                       Order By mod1.euX_Oben_mm
-                       Group By euX_Oben_mm = mod1.euX_Oben_mm Into GroupM = Group
+                       Order By mod1.Top_cm * 10
+                       Group By euX_Oben_mm = mod1.Top_cm * 10 Into GroupM = Group
                        Order By euX_Oben_mm).ToDictionary(Function(gg) gg.euX_Oben_mm, Function(gg) gg.GroupM.ToList)
 
             Dim countModuleInReihe As Int32
