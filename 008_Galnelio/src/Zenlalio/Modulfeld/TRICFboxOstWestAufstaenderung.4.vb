@@ -36,20 +36,20 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             Dim ballastNeigungsoptimiert As Double = 0.0
             Dim ballastNichtNeigungsoptimiert As Double = 0.0
 
-            ' Hoehe is divided by 1000 before use, so 12000 becomes 12.0.
+            ' Gebaeudehoehe is divided by 1000 before use, so 12000 becomes 12.0.
             Dim ballastwert As Double = Gestellsystem.berechneBallastProM2(stc.Lastbereich, nichtNeigungsoptimiert, _
-                CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Hoehe / 1000.0, _
+                CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Gebaeudehoehe / 1000.0, _
                 Gestellsystem.Rooftilt, Gestellsystem.HeightROFW, Gestellsystem.WidthROFL, anzahlStuetzen, anzahlLastbereiche)
 
             ' Only one variant is computed. The other stays 0.0, so its zone maximum gets 0.0 from
             ' this module.
             If nichtNeigungsoptimiert Then
                 ballastNichtNeigungsoptimiert = Gestellsystem.berechneBallastProM2(stc.Lastbereich, True, _
-                    CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Hoehe / 1000.0, _
+                    CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Gebaeudehoehe / 1000.0, _
                     Gestellsystem.Rooftilt, Gestellsystem.HeightROFW, Gestellsystem.WidthROFL, anzahlStuetzen, anzahlLastbereiche)
             Else
                 ballastNeigungsoptimiert = Gestellsystem.berechneBallastProM2(stc.Lastbereich, False, _
-                    CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Hoehe / 1000.0, _
+                    CType(Me.Roofelemente, Galnelio.Dachzeichnung.RoofElemente).parentRoof.Gebaeudehoehe / 1000.0, _
                     Gestellsystem.Rooftilt, Gestellsystem.HeightROFW, Gestellsystem.WidthROFL, anzahlStuetzen, anzahlLastbereiche)
             End If
 
