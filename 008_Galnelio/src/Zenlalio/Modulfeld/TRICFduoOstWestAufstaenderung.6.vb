@@ -16,7 +16,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
         ' Units form a row only if their Top_cm values are exactly equal. Sorting by Left_cm before
         ' grouping keeps each row's units left to right, and rows are added in ascending Y.
         Dim _Zeilen = (From _Generator In PVGeneratorEinheiten
-                       Where _Generator.DBIDGesonderteBehandlung = p_IDGesonderteBehandlung
+                       Where TypeOf _Generator Is GeneratorEinheitControl AndAlso DirectCast(_Generator, GeneratorEinheitControl).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung
                        Order By _Generator.Left_cm
                        Group By _ZeileY = _Generator.Top_cm Into Group
                        Order By _ZeileY).ToDictionary(Function(_Item) _Item._ZeileY, Function(_Item) _Item.Group.ToList())
