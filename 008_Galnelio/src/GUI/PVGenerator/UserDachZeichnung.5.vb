@@ -73,43 +73,43 @@ Partial Public Class UserDachZeichnung
     ''' Moves go through the same path as the number pad keys: 6 right, 4 left, 8 up, 2 down.
     ''' </summary>
     Public Sub ShiftRightSelectedModul()
-        Me.intelliDachEinheit.keyPressed("NumPad6")
+        Me.intelliDachEinheit.tasteSenden("NumPad6")
     End Sub
     Public Sub ShiftLeftSelectedModul()
-        Me.intelliDachEinheit.keyPressed("NumPad4")
+        Me.intelliDachEinheit.tasteSenden("NumPad4")
     End Sub
     Public Sub ShiftUpSelectedModul()
-        Me.intelliDachEinheit.keyPressed("NumPad8")
+        Me.intelliDachEinheit.tasteSenden("NumPad8")
     End Sub
     Public Sub ShiftDownSelectedModul()
-        Me.intelliDachEinheit.keyPressed("NumPad2")
+        Me.intelliDachEinheit.tasteSenden("NumPad2")
     End Sub
     Public Sub DeleteSelectedModulOrAllModul()
         Me.intelliDachEinheit.RoofElements.deleteSelectedModulOrAllModul()
     End Sub
 #End Region
     Public Sub selectiereOderDeselektierAlleModule()
-        Me.intelliDachEinheit.RoofElements.alleModuleSelektieren()
+        Me.intelliDachEinheit.RoofElements.selectiereAllePVModules()
     End Sub
     Public Sub baueModulAnOben(ByVal p_anZahlAnzubauenderModule As Integer)
         ' The snapshot is taken before the change, so it holds the layout as it was before the
         ' modules are added.
         Me.speicherSnapShot()
         ' True builds upwards, False downwards; the count gives how many modules are added.
-        Me.intelliDachEinheit.RoofElements.baueModulAn(True, p_anZahlAnzubauenderModule)
+        Me.intelliDachEinheit.AddModulBaueModulAnObenOderUnten(True, p_anZahlAnzubauenderModule)
     End Sub
     Public Sub baueModulAnUnten(ByVal p_anZahlAnzubauenderModule As Integer)
         Me.speicherSnapShot()
-        Me.intelliDachEinheit.RoofElements.baueModulAn(False, p_anZahlAnzubauenderModule)
+        Me.intelliDachEinheit.AddModulBaueModulAnObenOderUnten(False, p_anZahlAnzubauenderModule)
     End Sub
     Public Sub baueModulAnLinks(ByVal p_anZahlAnzubauenderModule As Integer)
         Me.speicherSnapShot()
         ' For crosswise building, True means left and False means right.
-        Me.intelliDachEinheit.RoofElements.baueModulQuerAn(True, p_anZahlAnzubauenderModule)
+        Me.intelliDachEinheit.AddModulBaueModulAnLinksOderRechts(True, p_anZahlAnzubauenderModule)
     End Sub
     Public Sub baueModulAnRechts(ByVal p_anZahlAnzubauenderModule As Integer)
         Me.speicherSnapShot()
-        Me.intelliDachEinheit.RoofElements.baueModulQuerAn(False, p_anZahlAnzubauenderModule)
+        Me.intelliDachEinheit.AddModulBaueModulAnLinksOderRechts(False, p_anZahlAnzubauenderModule)
     End Sub
     Public Sub zeigeRaster()
         ' The second argument is True to hide the grid and False to show it, as versteckeRaster
@@ -125,17 +125,17 @@ Partial Public Class UserDachZeichnung
     Public Sub addModuleLaengs()
         Me.speicherSnapShot()
         ' True adds lengthwise modules, False crosswise ones.
-        Me.intelliDachEinheit.RoofElements.addModule(True)
+        Me.intelliDachEinheit.AddModulQuerOderLaengs(True)
     End Sub
 
     Public Sub addModuleQuer()
         Me.speicherSnapShot()
-        Me.intelliDachEinheit.RoofElements.addModule(False)
+        Me.intelliDachEinheit.AddModulQuerOderLaengs(False)
     End Sub
 
     'Alle PV Module selektieren
     Public Sub selectiereAllePVModule()
-        Me.intelliDachEinheit.selektiereAllePVModule()
+        Me.intelliDachEinheit.selectiereAllePVModule()
     End Sub
 
     'Kopiert eine Selection
@@ -154,7 +154,7 @@ Partial Public Class UserDachZeichnung
     End Sub
 
     Public Sub importDatenAusDatenDachzeichnung(ByVal p_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung)
-        Me.intelliDachEinheit.loadVmDatenbank(p_DatenDachzeichnung)
+        Me.intelliDachEinheit.importDatenAusDatenDachzeichnung(p_DatenDachzeichnung)
         For Each generator As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit In Me.intelliDachEinheit.RoofElements.PvGeneratorEinheiten
         Next
     End Sub

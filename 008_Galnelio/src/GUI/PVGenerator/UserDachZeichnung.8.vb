@@ -133,6 +133,11 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventUserDachzeichnungVerlaufHatSichGeaendert(Me, New EventArgs, listDatenDachzeichnungVor.Count > 0, listDatenDachzeichnungZurueck.Count > 0)
     End Sub
 
+    ''' <summary>Legt vor einer Aenderung der Belegung einen Rueckgaengig-Schritt mit dem jetzigen Stand des Dachs an.</summary>
+    Private Sub speicherSnapShot()
+        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_PLATZIEREN, CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung))
+    End Sub
+
 #End Region 'Verlauf
 
 #Region "Roof1"

@@ -18,8 +18,8 @@ Partial Public Class UserDachZeichnung
     Private Sub buModuleEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         RaiseEvent eventWaitingStatusChanged(True)
         ' The undo point is taken before the removal, so undoing brings the removed modules back.
-        Me.addUndoPoint()
-        Me.DZFC1.aktuelleRoofElemente.moduleEntfernen()
+        Me.speicherSnapShot()
+        Me.Roof1.RoofElemente.DeleteSelectedModulOrAllModul()
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
@@ -34,8 +34,8 @@ Partial Public Class UserDachZeichnung
         ' reflect the changed module layout.
         RaiseEvent eventModulAnzahlChanged(p_anz, p_roofID, p_neuBerechnen)
         Me.StatikModulfelder.Clear()
-        Me.addUndoPoint()
-        Me.aktualisieren()
+        Me.speicherSnapShot()
+        Me.aktualisiereDarstellung()
     End Sub
 
     Private Sub Roof1_DachobjektAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_AnzahlDachobjekte As Integer)
@@ -50,8 +50,8 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventWaitingStatusChanged(True)
         ' Skipped while Skalierung is 0. The factor is the reciprocal of the current Zoomfaktor,
         ' so a Zoomfaktor of 2.0 gives zoomen(0.5).
-        If Me.DZFC1.Skalierung <> 0.0F Then
-            Me.DZFC1.zoomen(1.0F / Me.DZFC1.aktuelleRoofElemente.Zoomfaktor)
+        If Me.Roof1.ScaleFactor <> 0.0F Then
+            Me.Roof1.zoomen(1.0F / Me.Roof1.RoofElemente.ScaleFactor)
         End If
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
@@ -60,13 +60,13 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventWaitingStatusChanged(True)
         ' 1.25 and 0.8 are reciprocals (1.25 × 0.8 = 1), so one step in followed by one step out
         ' gives the same total factor.
-        Me.DZFC1.zoomen(1.25F)
+        Me.Roof1.zoomen(1.25F)
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
     Private Sub Roof1_zoomOut_Roof(ByVal sender As Object, ByVal e As System.EventArgs)
         RaiseEvent eventWaitingStatusChanged(True)
-        Me.DZFC1.zoomen(0.8F)
+        Me.Roof1.zoomen(0.8F)
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
@@ -83,26 +83,26 @@ Partial Public Class UserDachZeichnung
     End Sub
 
     Private Sub Roof1_SelectedPVDisturbObjectChanged(ByRef sender As Dachobjekt)
-        RaiseEvent eventSelectedPVDisturbObjectChanged(sender, CType(Me.DZFC1.aktuelleRoofElemente, RoofElemente))
+        RaiseEvent eventSelectedPVDisturbObjectChanged(sender, Me.Roof1.RoofElemente)
     End Sub
 
     Private Sub Roof1_SelectedModulChanged(ByRef sender As Galnelio.Dachzeichnung.Controls.PVModul, ByVal e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
-        RaiseEvent SelectedModulChanged(sender, p_AnzahlSelectedPVModule, CType(Me.DZFC1.aktuelleRoofElemente, RoofElemente))
+        RaiseEvent SelectedModulChanged(sender, p_AnzahlSelectedPVModule, Me.Roof1.RoofElemente)
     End Sub
 
     'reiner Aggregator (Wrapper) - Ereignis von innen nach außen
     Private Sub Roof1_eventGestellsystemSchienenVerlaengernTechnischMoeglich(ByVal p_sender As Object, ByVal p_ModulHochkant As Boolean, ByRef r_Moeglich As Boolean)
         ' A Rallatix system decides by its subtype, even on a flat roof. If it is none of the
         ' three subtypes listed, r_Moeglich keeps the value the caller passed in.
-        If TypeOf Me.DZFC1.Dach.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
-            If TypeOf Me.DZFC1.Dach.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.EinlagigesKlemmsystem Then
+        If TypeOf Me.Roof1.DatenZeichnung.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
+            If TypeOf Me.Roof1.DatenZeichnung.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.EinlagigesKlemmsystem Then
                 r_Moeglich = True
-            ElseIf TypeOf Me.DZFC1.Dach.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then
+            ElseIf TypeOf Me.Roof1.DatenZeichnung.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then
                 r_Moeglich = True
-            ElseIf TypeOf Me.DZFC1.Dach.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.EinlegeSystem Then
+            ElseIf TypeOf Me.Roof1.DatenZeichnung.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.EinlegeSystem Then
                 r_Moeglich = False
             End If
-        ElseIf Me.DZFC1.Dach.Dachart = Dachart.FLACHDACH Then
+        ElseIf Me.Roof1.DatenZeichnung.Dachart = Dachart.FLACHDACH Then
             r_Moeglich = False
         Else
             r_Moeglich = True
@@ -124,9 +124,9 @@ Partial Public Class UserDachZeichnung
         ' The visible toolbar takes part of the space, so the drawing docks Bottom rather than
         ' filling the control.
         If Me.ToolStrip1.Visible Then
-            Me.DZFC1.Dock = DockStyle.Bottom
+            Me.Roof1.Dock = DockStyle.Bottom
         Else
-            Me.DZFC1.Dock = DockStyle.Fill
+            Me.Roof1.Dock = DockStyle.Fill
         End If
     End Sub
 

@@ -25,7 +25,7 @@ Partial Public Class UserPVSpeicherFilter
                 Exit Sub
             End If
 
-            p_PVSpeicherList = p_PVSpeicherList.OrderBy(Function(x As Galnelio.Artikel.PvSpeicher) x.BezeichnungLang).ToList
+            p_PVSpeicherList = p_PVSpeicherList.OrderBy(Function(x As Galnelio.Artikel.PvSpeicher) x.Bezeichnung).ToList
 
             Dim integerSpeicherInListNummern As New List(Of String)
 
@@ -53,7 +53,7 @@ weiterfuehren:
 
                 ' In this branch the rows come from the full m_PVSpeicherListe, restricted by the
                 ' article numbers collected above, not from the list passed in.
-                p_PVSpeicherList = m_PVSpeicherListe.OrderBy(Function(x As Galnelio.Artikel.PvSpeicher) x.BezeichnungLang).ToList
+                p_PVSpeicherList = m_PVSpeicherListe.OrderBy(Function(x As Galnelio.Artikel.PvSpeicher) x.Bezeichnung).ToList
             End If
 
             Dim dblMaxStrangSpannung As Double = getMaxStrangSpannung()
@@ -184,7 +184,7 @@ weiterfuehren:
     End Sub
     Private Sub filterNachPVSpeicherfilterAufGUI()
 
-        Me.fillGefilterteListView(CType(Me.Filter, Galnelio.PVGenerator.FilterPVSpeicher).PVModuleVorsortieren(m_PVSpeicherListe, 0))
+        Me.fillGefilterteListView(Me.getPVSpeicherFilterVonGUI().PVModuleVorsortieren(m_PVSpeicherListe, 0))
 
         ' After filtering, every row is checked.
         toggleCheckedPVSpeicher(True)
@@ -209,19 +209,19 @@ weiterfuehren:
 
         Dim i As Integer
 
-        Me.fillGefilterteListView(CType(Me.Filter, Galnelio.PVGenerator.FilterPVSpeicher).PVModuleVorsortieren(m_PVSpeicherListe, 0))
+        Me.fillGefilterteListView(Me.getPVSpeicherFilterVonGUI().PVModuleVorsortieren(m_PVSpeicherListe, 0))
 
         If Not p_Filter Is Nothing Then
 
             setzeSpeicherklasse(p_Filter.Speicherklasse, True)
 
-            Me.BerechnungssystemCheck.Checked = p_Filter.BerechnungssystemCheck
+            Me.BerechnungssystemCheck.Checked = p_Filter.Berechnungssystem_checked
             If Me.BerechnungssystemCombo.Items.Count > 0 Then
                 Me.BerechnungssystemCombo.SelectedItem = p_Filter.Berechnungssystem
             End If
 
-            Me.VerfuegbarCheck.Checked = p_Filter.Filterverfuegbarkeit
-            Me.FoerderfaehigCheck.Checked = p_Filter.FoerderfaehigCheck
+            Me.VerfuegbarCheck.Checked = p_Filter.Aktuell_checked
+            Me.FoerderfaehigCheck.Checked = p_Filter.Foerderfaehig_checked
 
             If Me.FoerderfaehigCombo.Items.Count > 0 Then
                 Me.FoerderfaehigCombo.SelectedItem = IIf(p_Filter.Foerderfaehig, Entscheidung.JA, Entscheidung.NEIN)
@@ -237,18 +237,18 @@ weiterfuehren:
                 Me.EigeneCombo.SelectedItem = IIf(p_Filter.eigenerArtikel, Entscheidung.JA, Entscheidung.NEIN)
             End If
 
-            Me.ZyklenCheck.Checked = p_Filter.ZyklenCheck
-            Me.ZyklenMin.Text = p_Filter.MinAnzahlZyklen
+            Me.ZyklenCheck.Checked = p_Filter.AnzahlMaxZyklen_checked
+            Me.ZyklenMin.Text = p_Filter.AnzahlMaxZyklen
 
-            Me.KapazitaetCheck.Checked = p_Filter.KapazitaetCheck
-            Me.KapazitaetMin.Text = p_Filter.KapazitaetMin
-            Me.KapazitaetMax.Text = p_Filter.KapazitaetMax
+            Me.KapazitaetCheck.Checked = p_Filter.Kapazitaet_kwh_checked
+            Me.KapazitaetMin.Text = p_Filter.Kapazitaet_Von_kwh
+            Me.KapazitaetMax.Text = p_Filter.Kapazitaet_Bis_kwh
 
-            Me.HerstellerCheck.Checked = p_Filter.HerstellerCheck
+            Me.HerstellerCheck.Checked = p_Filter.PVSpeicherHerstellerFilter_checked
 
             ' The list is filled again after the filter controls are set, and before the checks
             ' below, because those checks apply to the rows built here.
-            Me.fillGefilterteListView(CType(Me.Filter, Galnelio.PVGenerator.FilterPVSpeicher).PVModuleVorsortieren(m_PVSpeicherListe, 0))
+            Me.fillGefilterteListView(Me.getPVSpeicherFilterVonGUI().PVModuleVorsortieren(m_PVSpeicherListe, 0))
 
             checkeCheckboxenHerstellerListView(p_Filter.PVSpeicherHerstellerFilterListe)
             checkeCheckboxenPVSpeicherListView(p_Filter.CheckedArtikelnummerListe)
@@ -263,7 +263,7 @@ weiterfuehren:
             ' There is no exit on a match, so the last matching entry is selected; with no match
             ' the selection stays as it was.
             For i = 0 To Me.DatenbankCombo.Items.Count - 1
-                If CType(Me.DatenbankCombo.Items.Item(i), Datenbank).Equals(p_Filter.Datenbank) Then
+                If CType(Me.DatenbankCombo.Items.Item(i), Datenbank).Equals(p_Filter.NurEigeneArtikel) Then
                     Me.DatenbankCombo.SelectedIndex = i
                 End If
             Next
