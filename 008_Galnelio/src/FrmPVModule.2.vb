@@ -31,7 +31,7 @@ Partial Public Class FrmPVModule
         If m_aktuelzuEditierendesPvModul Is Nothing Then
             neueFreigabe = m_Freigabe
         Else
-            neueFreigabe = m_aktuelzuEditierendesPvModul.Freigabe
+            neueFreigabe = m_aktuelzuEditierendesPvModul.Laenderfreigabe
         End If
 
         laender = New List(Of Galnelio.Artikel.Laenderfreigabe.Land)
@@ -51,7 +51,7 @@ Partial Public Class FrmPVModule
         If frm.DialogResult = Windows.Forms.DialogResult.OK Then
             m_Freigabe = frm.Freigabe
             If m_aktuelzuEditierendesPvModul IsNot Nothing Then
-                m_aktuelzuEditierendesPvModul.Freigabe = frm.Freigabe
+                m_aktuelzuEditierendesPvModul.Laenderfreigabe = frm.Freigabe
             End If
         End If
     End Sub

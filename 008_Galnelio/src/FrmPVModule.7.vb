@@ -36,8 +36,8 @@ Partial Public Class FrmPVModule
         neuePVModul.Artikelnummer = Me.TextBoxArtikelnummer.Text.Trim()
         neuePVModul.Bezeichnung = New ArtikelText(Me.TextBoxBezeichnungDeutsch.Text.Trim(), Me.TextBoxBezeichnungEnglisch.Text.Trim(), String.Empty, String.Empty, String.Empty, String.Empty)
 
-        neuePVModul.Imp = Me.TextBoxImpp.getValueAsDecimal(0)
-        neuePVModul.Isc = Me.TextBoxIsc.getValueAsDecimal(0)
+        neuePVModul.Impp_A = Me.TextBoxImpp.getValueAsDecimal(0)
+        neuePVModul.Isc_A = Me.TextBoxIsc.getValueAsDecimal(0)
 
         ' An empty or non-positive nominal power falls back to Impp × Vmpp, e.g. 9 × 33 = 297.
         If String.IsNullOrEmpty(Me.TextBoxPNenn.Text) Then
@@ -53,33 +53,33 @@ Partial Public Class FrmPVModule
         ' Same conversion for each coefficient. Each one is scaled by its own base value: Impp,
         ' Isc, Vmpp or Voc.
         If Me.TextBoxTkImpp.Unit = "TK_UNIT" Then
-            neuePVModul.TKImpp = Me.TextBoxTkImpp.getValueAsDecimal(0) / 100 * Me.TextBoxImpp.getValueAsDecimal(0)
+            neuePVModul.TK_Impp_AproK = Me.TextBoxTkImpp.getValueAsDecimal(0) / 100 * Me.TextBoxImpp.getValueAsDecimal(0)
         Else
-            neuePVModul.TKImpp = Me.TextBoxTkImpp.getValueAsDecimal(0)
+            neuePVModul.TK_Impp_AproK = Me.TextBoxTkImpp.getValueAsDecimal(0)
         End If
 
         If Me.TextBoxTkIsc.Unit = "TK_UNIT" Then
-            neuePVModul.TKIsc = Me.TextBoxTkIsc.getValueAsDecimal(0) / 100 * Me.TextBoxIsc.getValueAsDecimal(0)
+            neuePVModul.TK_Isc_AproK = Me.TextBoxTkIsc.getValueAsDecimal(0) / 100 * Me.TextBoxIsc.getValueAsDecimal(0)
         Else
-            neuePVModul.TKIsc = Me.TextBoxTkIsc.getValueAsDecimal(0)
+            neuePVModul.TK_Isc_AproK = Me.TextBoxTkIsc.getValueAsDecimal(0)
         End If
 
         If Me.TextBoxTkVmpp.Unit = "TK_UNIT" Then
-            neuePVModul.TKVmpp = Me.TextBoxTkVmpp.getValueAsDecimal(0) / 100 * Me.TextBoxVmpp.getValueAsDecimal(0)
+            neuePVModul.TK_Umpp_VproK = Me.TextBoxTkVmpp.getValueAsDecimal(0) / 100 * Me.TextBoxVmpp.getValueAsDecimal(0)
         Else
-            neuePVModul.TKVmpp = Me.TextBoxTkVmpp.getValueAsDecimal(0)
+            neuePVModul.TK_Umpp_VproK = Me.TextBoxTkVmpp.getValueAsDecimal(0)
         End If
 
         If Me.TextBoxTkVoc.Unit = "TK_UNIT" Then
-            neuePVModul.TKVoc = Me.TextBoxTkVoc.getValueAsDecimal(0) / 100 * Me.TextBoxVoc.getValueAsDecimal(0)
+            neuePVModul.TK_Uoc_VproK = Me.TextBoxTkVoc.getValueAsDecimal(0) / 100 * Me.TextBoxVoc.getValueAsDecimal(0)
         Else
-            neuePVModul.TKVoc = Me.TextBoxTkVoc.getValueAsDecimal(0)
+            neuePVModul.TK_Uoc_VproK = Me.TextBoxTkVoc.getValueAsDecimal(0)
         End If
 
         neuePVModul.Laenge = Me.TextBoxLaenge.getValueAsDecimal(0)
         neuePVModul.Breite = Me.TextBoxBreite.getValueAsDecimal(0)
         neuePVModul.Gewicht = Me.TextBoxGewicht.getValueAsDecimal(0)
-        neuePVModul.Hoehe = Me.TextBoxHoehe.getValueAsDecimal(0)
+        neuePVModul.Dicke_mm = Me.TextBoxHoehe.getValueAsDecimal(0)
 
         If String.IsNullOrEmpty(Me.TextBoxWirkungsgrad.Text) Then
             neuePVModul.Wirkungsgrad = (Me.TextBoxImpp.getValueAsDecimal(0) * Me.TextBoxVmpp.getValueAsDecimal(0)) / (Me.TextBoxLaenge.getValueAsDecimal(0) / 1000 * Me.TextBoxBreite.getValueAsDecimal(0) / 1000 * 1000)
@@ -91,17 +91,17 @@ Partial Public Class FrmPVModule
             End If
         End If
 
-        neuePVModul.Vm = Me.TextBoxVmpp.getValueAsDecimal(0)
-        neuePVModul.Voc = Me.TextBoxVoc.getValueAsDecimal(0)
-        neuePVModul.MaxSystemspannung = Me.TextBoxMaxSystemspannung.getValueAsDecimal(0)
+        neuePVModul.Umpp_V = Me.TextBoxVmpp.getValueAsDecimal(0)
+        neuePVModul.Uoc_V = Me.TextBoxVoc.getValueAsDecimal(0)
+        neuePVModul.UmaxSystem_V = Me.TextBoxMaxSystemspannung.getValueAsDecimal(0)
         neuePVModul.Hersteller = Me.getHersteller()
         ' An empty selection gives Nothing, and an item of another type throws
         ' InvalidCastException.
         neuePVModul.Zellenmaterial = DirectCast(Me.ComboBoxZellenmaterial.SelectedItem, Zellenmaterial)
-        neuePVModul.Zellen = DirectCast(Me.ComboBoxZellen.SelectedItem, Zellen)
+        neuePVModul.Technologie = DirectCast(Me.ComboBoxZellen.SelectedItem, Zellen)
         neuePVModul.Rahmentyp = DirectCast(Me.ComboBox_Rahmentyp.SelectedItem, PVModulrahmen)
         neuePVModul.Einheit = Unit.STUECK
-        neuePVModul.ErstelltAm = Now
+        neuePVModul.Erstellungsdatum = Now
 
         istAufdachfaehig = False
         ' Object.Equals returns False when nothing is selected, so anything but JA means not
@@ -110,7 +110,7 @@ Partial Public Class FrmPVModule
             istAufdachfaehig = True
         End If
         neuePVModul.Aufdachfaehig = istAufdachfaehig
-        neuePVModul.Freigabe = m_Freigabe
+        neuePVModul.Laenderfreigabe = m_Freigabe
 
         ' Only a new module is checked for duplicates, and a duplicate returns Nothing, so callers
         ' must handle Nothing. A module being edited is never checked.

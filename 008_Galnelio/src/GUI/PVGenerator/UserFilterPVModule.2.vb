@@ -178,7 +178,7 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
             End If
         Else
             ' Without saving, the current state of the lists is remembered for the next setAktiv.
-            m_LastFilter = CType(getFilterModul(), Galnelio.PVGenerator.FilterPVModule)
+            m_LastFilter = getFilterVonGUI()
         End If
 
         Me.Visible = False
@@ -257,11 +257,11 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
         ' Zero or a negative count hides the status entry.
         If p_count > 0 Then
 
-            showStatus(p_statusObj)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_statusObj)
 
         Else
 
-            hideStatus(p_statusObj)
+            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_statusObj)
 
         End If
 

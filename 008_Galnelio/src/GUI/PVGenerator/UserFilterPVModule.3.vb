@@ -216,7 +216,7 @@ Namespace GUI.PVGenerator
 
             ' Skipped only when the name is empty and the filter is in use.
             If Not String.IsNullOrEmpty(p_filterName) OrElse Not p_useFilterPVModule Then
-                Me.setzeFilter(p_filterName, p_useFilterPVModule)
+                Me.initComboBoxFilter(p_filterName, p_useFilterPVModule)
             End If
 
         End Sub

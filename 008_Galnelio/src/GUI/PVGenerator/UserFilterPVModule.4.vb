@@ -113,7 +113,7 @@ Partial Public Class UserFilterPVModule
                 If (Not ListeModulrahmen.Contains(aktuellesObj.Rahmen)) Then
                     ' Frames without a Bezeichnung are left out, as well as modules without a
                     ' frame.
-                    If Not String.IsNullOrEmpty(aktuellesObj.Rahmen.Bezeichnung) Then
+                    If Not String.IsNullOrEmpty(aktuellesObj.Rahmen.TextKey) Then
                         ListeModulrahmen.Add(aktuellesObj.Rahmen)
                     End If
                 End If
@@ -217,11 +217,11 @@ Partial Public Class UserFilterPVModule
                 If Me.comboFilterWaehlen.Items.Count > 0 Then
                     ' With the checkbox on but no selection, the filter stays Nothing and both
                     ' events below still receive Nothing.
-                    p_ObjFilterPVModule = m_GespeicherteFilter.getFilterByName(Me.get_Filter_name())
+                    p_ObjFilterPVModule = m_GespeicherteFilter.getFilter(Me.get_Filter_name())
                 End If
             End If
         Else
-            p_ObjFilterPVModule = Me.erstelleFilterPVModule()
+            p_ObjFilterPVModule = Me.getFilterVonGUI()
         End If
 
         ' Liste aktualisieren 
@@ -233,7 +233,7 @@ Partial Public Class UserFilterPVModule
         Call Me.EintragInCbComboGefiltert()
 
         ' Status Monitor wird aktualisiert
-        Call Me.SetStatusObject(Me.p_statusObjSpeichern)
+        Call Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, Me.p_statusObjSpeichern)
 
     End Sub
 

@@ -63,7 +63,7 @@ Partial Public Class UserFilterPVModule
             ' The lookup runs only with a selection in a non-empty list. Otherwise the event below
             ' is raised with a Nothing filter.
             If Me.comboFilterWaehlen.SelectedIndex <> -1 AndAlso Me.comboFilterWaehlen.Items.Count > 0 Then
-                p_filter = CType(m_GespeicherteFilter.getFilter(getGewaehltenFilterNamen()), FilterPVModule)
+                p_filter = CType(m_GespeicherteFilter.getFilter(get_Filter_name()), FilterPVModule)
             End If
         Else
             p_filter = getFilterVonGUI()
@@ -71,7 +71,7 @@ Partial Public Class UserFilterPVModule
         RaiseEvent FilterPVModuleVorsotieren(Me, p_filter)
 
         aktualisiereButtons()
-        zeigeStatus(p_statusObjSpeichern)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_statusObjSpeichern)
     End Sub
 
     Private Sub comboFilterWaehlen_EnabledChanged(p_sender As Object, p_e As EventArgs)
@@ -109,7 +109,7 @@ Partial Public Class UserFilterPVModule
         If Me.comboFilterWaehlen.SelectedIndex <> -1 Then
             If e.KeyCode = Windows.Forms.Keys.Delete Then
 
-                loescheGewaehltenFilter()
+                loescheFilter()
 
             End If
         End If
@@ -138,7 +138,7 @@ Partial Public Class UserFilterPVModule
         p_filter = Nothing
         If CbArtdesFilters.Checked Then
             If Me.comboFilterWaehlen.SelectedIndex <> -1 AndAlso Me.comboFilterWaehlen.Items.Count > 0 Then
-                p_filter = CType(m_GespeicherteFilter.getFilter(getGewaehltenFilterNamen()), FilterPVModule)
+                p_filter = CType(m_GespeicherteFilter.getFilter(get_Filter_name()), FilterPVModule)
             End If
         Else
             p_filter = getFilterVonGUI()
@@ -178,16 +178,16 @@ Partial Public Class UserFilterPVModule
             neuerFilterName = String.Empty
             ' In overwrite mode the name comes from the existing filter picked in the dialog, not
             ' from the text field.
-            If f.rbVorhandenenUeberschreiben.Checked Then
-                neuerFilterName = CStr(f.comboVorhandeneFilter.SelectedItem)
+            If f.radioVorhandenerFilter.Checked Then
+                neuerFilterName = CStr(f.cmbFilterWaehlen.SelectedItem)
             Else
-                neuerFilterName = f.txtFilterName.Text
+                neuerFilterName = f.txtNeuerFilterName.Text
             End If
 
             ' This may store Nothing when no cell type or frame is selected.
-            m_GespeicherteFilter.addFilter(neuerFilterName, getFilterVonGUI())
-            zeigeMeldung(msg_objGespeichert)
-            ladeFilterListe(neuerFilterName, True)
+            m_GespeicherteFilter.setFilter(neuerFilterName, getFilterVonGUI())
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, msg_objGespeichert)
+            initComboBoxFilter(neuerFilterName, True)
 
         End If
 
@@ -204,7 +204,7 @@ Partial Public Class UserFilterPVModule
     End Sub
 
     Private Sub buFilterLoeschen_Click(p_sender As Object, p_e As EventArgs)
-        loescheGewaehltenFilter()
+        loescheFilter()
     End Sub
 
     Private Sub comboFilterWaehlen_SelectedIndexChanged(p_sender As Object, p_e As EventArgs)
