@@ -27,8 +27,8 @@ Partial Public Class UserMenuDachzeichnung
     Private Sub init_menuLeiste()
         Try
             ' The strip must take the control width before the gradient bitmap further down is
-            ' sized from MenuStrip.Width.
-            MenuStrip.Size = New System.Drawing.Size(Me.Width, MenuStrip.Size.Height)
+            ' sized from iconLeiste.Width.
+            iconLeiste.Size = New System.Drawing.Size(Me.Width, iconLeiste.Size.Height)
 
             ' Bearbeiten
             menuItemCut.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.57.gif"))
@@ -227,20 +227,20 @@ Partial Public Class UserMenuDachzeichnung
                 ' ---Hintergrundbild----
                 Dim g As Graphics
                 ' Bild laden
-                Dim bmp As Bitmap = New Bitmap(MenuStrip.Width, MenuStrip.Height)
+                Dim bmp As Bitmap = New Bitmap(iconLeiste.Width, iconLeiste.Height)
 
                 g = Graphics.FromImage(bmp)
 
                 Dim LGB As Drawing2D.LinearGradientBrush
                 ' With Vertical mode, the gradient runs from BackgroundColor at the top to
                 ' ContrastColor at the bottom.
-                LGB = New Drawing2D.LinearGradientBrush(New Rectangle(MenuStrip.Location, MenuStrip.Size), BackgroundColor, ContrastColor, Drawing2D.LinearGradientMode.Vertical)
+                LGB = New Drawing2D.LinearGradientBrush(New Rectangle(iconLeiste.Location, iconLeiste.Size), BackgroundColor, ContrastColor, Drawing2D.LinearGradientMode.Vertical)
 
-                g.FillRectangle(LGB, New Rectangle(MenuStrip.Location, MenuStrip.Size))
+                g.FillRectangle(LGB, New Rectangle(iconLeiste.Location, iconLeiste.Size))
 
                 ' Stretch scales the fixed-size bitmap if the strip is resized later.
-                MenuStrip.BackgroundImageLayout = ImageLayout.Stretch
-                MenuStrip.BackgroundImage = bmp
+                iconLeiste.BackgroundImageLayout = ImageLayout.Stretch
+                iconLeiste.BackgroundImage = bmp
                 ' ------- Hintergrundbild fertig ------
 
                 AkkuNennleistungtoolStripTextBox.BackColor = Color.White
