@@ -45,7 +45,7 @@ Partial Public Class FrmPVSpeicher
                         RaiseEvent schreibePVSpeicherListeInBenutzerDatenbank(Me, m_PVSpeicherListBenutzer)
                         setStatus(m_toString(""))
                     End If
-                    aktualisiereListe()
+                    fillListViewOverview()
                     ' The Add above changed the list being iterated, so the loop must end here or
                     ' For Each throws on its next step.
                     Exit Sub
@@ -119,7 +119,7 @@ Partial Public Class FrmPVSpeicher
                     ' answers No.
                     If pvSelected.Equals(m_aktuelzuEditierendesPVSpeicher) Then
                         m_aktuelzuEditierendesPVSpeicher = Nothing
-                        zeigePVSpeicherAn(Nothing)
+                        schreibeWerte(Nothing)
                     End If
                     If ModMsgBox.MsgBox(Galnelio.Sprache.Language.getText(""), MsgBoxStyle.YesNo, Galnelio.Sprache.Language.getText(""), 0UI, 0US, 0) = MsgBoxResult.Yes Then
                         m_PVSpeicherListBenutzer.Remove(pvSelected)
@@ -130,7 +130,7 @@ Partial Public Class FrmPVSpeicher
                     If m_PVSpeicherListBenutzer IsNot Nothing Then
                         RaiseEvent schreibePVSpeicherListeInBenutzerDatenbank(Me, m_PVSpeicherListBenutzer)
                     End If
-                    aktualisiereListe()
+                    fillListViewOverview()
                     ' Leaving right after the first match is required: the next step of For Each
                     ' over a changed List throws InvalidOperationException.
                     Exit Sub
@@ -160,7 +160,7 @@ Partial Public Class FrmPVSpeicher
                     AndAlso pvSpeicherEintrag.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
 
                     m_aktuelzuEditierendesPVSpeicher = pvSpeicherEintrag
-                    Call zeigePVSpeicherAn(pvSpeicherEintrag)
+                    Call schreibeWerte(pvSpeicherEintrag)
 
                     Me.userRegisterkarten.zeigeRegisterkarte("")
                     Exit Sub

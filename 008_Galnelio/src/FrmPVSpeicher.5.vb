@@ -29,20 +29,20 @@ Partial Public Class FrmPVSpeicher
 
             Me.setStatus(Me.m_toString.Invoke(""))
 
-        ElseIf Me.validateEingaben() Then
+        ElseIf Me.checkPflichteingaben() Then
 
             Me.resetStatus()
 
             ' If createPVSpeicher returns Nothing, the save ends with no events and no status
             ' message.
-            Dim currentPVSpeicher As Galnelio.Artikel.PvSpeicher = Me.createPVSpeicher()
+            Dim currentPVSpeicher As Galnelio.Artikel.PvSpeicher = Me.getBenutzerPVspeicher()
 
             If currentPVSpeicher IsNot Nothing Then
 
                 If Me.m_aktuelzuEditierendesPVSpeicher Is Nothing Then
 
                     'Neuer PV-Speicher
-                    If Not Me.existiertPVSpeicher(currentPVSpeicher) Then
+                    If Not Me.testeObPVSpeicherSchonVorhandenIst(currentPVSpeicher) Then
 
                         ' Only entries accepted by istNeuerPVSpeicher get a fresh UID; others keep
                         ' the UID that createPVSpeicher gave them.
@@ -89,7 +89,7 @@ Partial Public Class FrmPVSpeicher
 
                 ' This also runs when existiertPVSpeicher found a duplicate, so the list view is
                 ' refreshed even though nothing was added and no status was set.
-                Me.fillListViewCopy()
+                Me.fillListViewCopy(m_PVSpeicherListMelvaTo)
 
             End If
 

@@ -222,7 +222,7 @@ Partial Public Class FrmPVSpeicher
         ' The distributor list must be loaded before it is passed to the copy list.
         DBAccAllePVSpeicherSonS()
         fillListViewCopy(m_PVSpeicherListMelvaTo)
-        fillListViewBenutzer()
+        fillListViewOverview()
     End Sub
 
     Private Sub checkNameExists(ByRef p_PvSpeicher As PvSpeicher)

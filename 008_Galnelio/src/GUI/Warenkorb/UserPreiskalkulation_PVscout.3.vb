@@ -37,7 +37,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             ' Modul des Gestellsystems
             Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
             If gestellCalnovia IsNot Nothing Then
-                Dim neuesGestellModul As Galnelio.Artikel.PVModul = DirectCast(Artikelstamm.getPVModul(gestellCalnovia.Modul.Artikelnummer), Galnelio.Artikel.PVModul)
+                Dim neuesGestellModul As Galnelio.Artikel.PVModul = DirectCast(ModPVscout.getPVModulAusDB(gestellCalnovia.Modul.Artikelnummer), Galnelio.Artikel.PVModul)
                 ' The comparison is on Preis alone, so a catalogue article with the same price is
                 ' never swapped in.
                 If neuesGestellModul IsNot Nothing AndAlso neuesGestellModul.Preis <> gestellCalnovia.Modul.Preis Then
@@ -48,7 +48,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             'Haken
             Dim haken As Calnovia.Artikel.Haken = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Haken, Calnovia.Artikel.Haken)
             If haken IsNot Nothing Then
-                Dim neuerHaken As Calnovia.Artikel.Haken = DirectCast(Artikelstamm.getHaken(haken.Artikelnummer), Calnovia.Artikel.Haken)
+                Dim neuerHaken As Calnovia.Artikel.Haken = DirectCast(ModDatenbankCalnovia.getDatabaseHakenCalnovia(haken.Artikelnummer), Calnovia.Artikel.Haken)
                 If neuerHaken IsNot Nothing AndAlso neuerHaken.Preis <> haken.Preis Then
                     ' The hook is kept both on BasisGestellsystem and on the Calnovia rack. Each
                     ' one gets its own Clone() of the catalogue hook so that both carry the new
@@ -63,7 +63,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             ' Modul
             Dim modul As Galnelio.Artikel.PVModul = CType(datenDachzeichnung.Modul, Galnelio.Artikel.PVModul)
             If modul IsNot Nothing Then
-                Dim neuesModul As Galnelio.Artikel.PVModul = DirectCast(Artikelstamm.getPVModul(modul.Artikelnummer), Galnelio.Artikel.PVModul)
+                Dim neuesModul As Galnelio.Artikel.PVModul = DirectCast(ModPVscout.getPVModulAusDB(modul.Artikelnummer), Galnelio.Artikel.PVModul)
                 If neuesModul IsNot Nothing AndAlso neuesModul.Preis <> modul.Preis Then
                     ' The roof module is also written to the Calnovia rack's Modul, so the roof
                     ' and the rack show the same price.
@@ -77,7 +77,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             ' Schraube
             Dim schraube As Calnovia.Artikel.Schraube = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schraube, Calnovia.Artikel.Schraube)
             If schraube IsNot Nothing Then
-                Dim neueSchraube As Calnovia.Artikel.Schraube = DirectCast(Artikelstamm.getSchraube(schraube.Artikelnummer), Calnovia.Artikel.Schraube)
+                Dim neueSchraube As Calnovia.Artikel.Schraube = DirectCast(ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(schraube.Artikelnummer), Calnovia.Artikel.Schraube)
                 If neueSchraube IsNot Nothing AndAlso neueSchraube.Preis <> schraube.Preis Then
                     ' Besides BasisGestellsystem, the screw is mirrored into a field that depends
                     ' on the rack type. Aufstaenderung uses EtageSchraube1, KlemmsystemEinlagig
@@ -99,7 +99,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             'Stütze
             Dim stuetze As Calnovia.Artikel.Stuetze = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Stuetze, Calnovia.Artikel.Stuetze)
             If stuetze IsNot Nothing Then
-                Dim neueStuetze As Calnovia.Artikel.Stuetze = DirectCast(Artikelstamm.getStuetze(stuetze.Artikelnummer), Calnovia.Artikel.Stuetze)
+                Dim neueStuetze As Calnovia.Artikel.Stuetze = DirectCast(ModDatenbankCalnovia.getDatabaseStuetzenCalnovia(stuetze.Artikelnummer), Calnovia.Artikel.Stuetze)
                 If neueStuetze IsNot Nothing AndAlso neueStuetze.Preis <> stuetze.Preis Then
                     ' The support is kept only on BasisGestellsystem, so no rack field is updated.
                     CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Stuetze = DirectCast(neueStuetze.Clone(), Calnovia.Artikel.Stuetze)
@@ -109,7 +109,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             ' Schiene 1
             Dim schiene1 As Calnovia.Artikel.Schiene = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schiene1, Calnovia.Artikel.Schiene)
             If schiene1 IsNot Nothing Then
-                Dim neueSchiene1 As Calnovia.Artikel.Schiene = DirectCast(Artikelstamm.getSchiene(schiene1.Artikelnummer), Calnovia.Artikel.Schiene)
+                Dim neueSchiene1 As Calnovia.Artikel.Schiene = DirectCast(ModDatenbankCalnovia.getDatabaseSchieneCalnovia(schiene1.Artikelnummer), Calnovia.Artikel.Schiene)
                 If neueSchiene1 IsNot Nothing AndAlso neueSchiene1.Preis <> schiene1.Preis Then
                     schiene1 = DirectCast(neueSchiene1.Clone(), Calnovia.Artikel.Schiene)
                 End If
@@ -118,7 +118,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             ' Schiene 2
             Dim schiene2 As Calnovia.Artikel.Schiene = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schiene2, Calnovia.Artikel.Schiene)
             If schiene2 IsNot Nothing Then
-                Dim neueSchiene2 As Calnovia.Artikel.Schiene = DirectCast(Artikelstamm.getSchiene(schiene2.Artikelnummer), Calnovia.Artikel.Schiene)
+                Dim neueSchiene2 As Calnovia.Artikel.Schiene = DirectCast(ModDatenbankCalnovia.getDatabaseSchieneCalnovia(schiene2.Artikelnummer), Calnovia.Artikel.Schiene)
                 If neueSchiene2 IsNot Nothing AndAlso neueSchiene2.Preis <> schiene2.Preis Then
                     schiene2 = DirectCast(neueSchiene2.Clone(), Calnovia.Artikel.Schiene)
                 End If
