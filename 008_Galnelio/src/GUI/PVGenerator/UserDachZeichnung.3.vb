@@ -11,7 +11,7 @@ Namespace GUI.PVGenerator
         Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
             ' The mode is switched to MODUL before the data is read out for saving, so the saved
             ' state always has this mode.
-            getCurrentUserRoofComplete.RoofElements.Mode = enumDachModus.MODUL
+            getCurrentUserRoofComplete.RoofElements.DachModus = enumDachModus.ModulEbene
             If getCurrentUserRoofComplete.Dachdaten.Gestellsystem IsNot Nothing Then
                 ' For the Garleren mounting system, the module field list is replaced by an empty
                 ' list before saving. Its fields are therefore never part of the saved data.
@@ -55,12 +55,13 @@ Namespace GUI.PVGenerator
 
             setAuslegungsBar(True)
 
-            zoomOriginal()
+            getCurrentUserRoofComplete.RoofElements.RoofZoomBack()
 
-            getCurrentUserRoofComplete.RoofElements.ReadOnlyMode = False
+            getCurrentUserRoofComplete.RoofElements.gesperrt = False
 
             ' Re-arms the discard question in allowToNavigate for this new visit to the step.
             ueberspringen = False
+            istAktiv = True
 
             RaiseEvent eventWaitingStatusChanged(False)
 
@@ -87,7 +88,7 @@ Namespace GUI.PVGenerator
 
                                         ' Modules are discarded only after an explicit Yes. A No
                                         ' keeps them, and saving still goes ahead.
-                                        getCurrentUserRoofComplete.RoofElements.DeleteAllModules(False, True)
+                                        getCurrentUserRoofComplete.RoofElements.DeleteAllModule()
 
                                         getCurrentUserRoofComplete.RoofElements.ClearCache()
                                     End If
@@ -130,6 +131,7 @@ Namespace GUI.PVGenerator
                 ' therefore starts with an empty history.
                 m_listDatenDachzeichnungVor = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
                 m_listDatenDachzeichnungZurueck = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
+                istAktiv = False
 
             End If
 
@@ -162,14 +164,14 @@ Namespace GUI.PVGenerator
 
                                     RaiseEvent eventWaitingStatusChanged(True)
 
-                                    getCurrentUserRoofComplete.RoofElements.DeleteAllModules(False, True)
+                                    getCurrentUserRoofComplete.RoofElements.DeleteAllModule()
 
                                     getCurrentUserRoofComplete.RoofElements.ClearCache()
 
                                     ' After a Yes, navigation is refused and the view returns to
                                     ' the top view, so the user stays on this step with an empty
                                     ' roof.
-                                    getCurrentUserRoofComplete.RoofElements.Mode = enumDachModus.DRAUFSICHT
+                                    getCurrentUserRoofComplete.RoofElements.DachModus = enumDachModus.GRUNDFLAECHE
 
                                     Return False
 

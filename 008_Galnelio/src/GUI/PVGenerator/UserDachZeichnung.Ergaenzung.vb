@@ -38,6 +38,9 @@ Partial Class UserDachZeichnung
         Return Me.Roof1
     End Function
 
+    ''' <summary>True, solange die Dachzeichnung der aktive Navigationsschritt ist (setAktiv bis setDeaktiv).</summary>
+    Private istAktiv As Boolean
+
     ''' <summary>Der Text eines Schlüssels in der eingestellten Sprache (für die Meldungen der Ansicht).</summary>
     Private Function S(ByVal p_TextKey As String) As String
         Return Global.ModPVscout.getText(p_TextKey)
