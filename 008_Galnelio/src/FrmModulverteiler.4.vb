@@ -80,14 +80,14 @@ Partial Public Class FrmModulverteiler
                 Next
             Next
         End If
-        Path = Folders.Galnelio
+        Path = ModPfadangaben.getPfadAnwenderDaten()
 
         d = New SaveFileDialog
         Dim Fileinfo As System.IO.FileInfo = New System.IO.FileInfo(Path)
-        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
-            System.IO.Directory.CreateDirectory(Folders.Galnelio)
+        If Not System.IO.Directory.Exists(ModPfadangaben.getPfadAnwenderDaten()) Then
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getPfadAnwenderDaten())
         End If
-        res = Folders.Galnelio
+        res = ModPfadangaben.getPfadAnwenderDaten()
         d.Title = Me.m_toString("STR_ExportModulverteiler")
         d.InitialDirectory = res
         d.Filter = Me.m_toString("STR_FilterModulverteiler")
@@ -123,11 +123,11 @@ Partial Public Class FrmModulverteiler
         Dim countV As Integer
 
         importList = New List(Of Galnelio.Artikel.Modulverteiler)
-        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
-            System.IO.Directory.CreateDirectory(Folders.Galnelio)
+        If Not System.IO.Directory.Exists(ModPfadangaben.getPfadAnwenderDaten()) Then
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getPfadAnwenderDaten())
         End If
         d = New OpenFileDialog
-        d.InitialDirectory = Folders.Galnelio
+        d.InitialDirectory = ModPfadangaben.getPfadAnwenderDaten()
         d.Filter = Me.m_toString("STR_FilterModulverteiler")
 
         If d.ShowDialog() = System.Windows.Forms.DialogResult.OK Then

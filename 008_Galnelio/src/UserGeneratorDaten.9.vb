@@ -172,7 +172,7 @@ Partial Public Class UserGeneratorDaten
             StatusMonitor.Message.DACHZEICHNUNG_STOCKSCHRAUBE_HOCHSICKE, _
             StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS)
 
-        If Me.IstTrapezeindeckung Then
+        If Me.istTrapez Then
 
             Me.setTrapezEingaben(True, Me.dach)
             StatusMonitor.Instanz.AddObjekt(infoHochsicke)

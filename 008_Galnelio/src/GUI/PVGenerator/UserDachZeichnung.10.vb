@@ -100,7 +100,7 @@ Partial Public Class UserDachZeichnung
                     aktualisiereDarstellung()
 
                 Case PVscout.Gestellsystem.BerechnungsModus.StatischesModulfeld
-                    berechneStatischesModulfeld()
+                    erstelleStatischeModulfelder()
                     aktualisiereDarstellung()
 
                 Case PVscout.Gestellsystem.BerechnungsModus.ExterneDLLVelterex

@@ -52,8 +52,8 @@ Namespace GUI.PVGenerator
             ' Old messages 550 and 551 are cleared before new ones are collected, so a repeated
             ' check does not stack them; 551 is the id of the hook count message below. The early
             ' returns above skip this, so their old messages stay.
-            StatusMeldungenEntfernen(550)
-            StatusMeldungenEntfernen(551)
+            ResetFehlermeldung(550)
+            ResetFehlermeldung(551)
             listMessages = New List(Of StatusMonitor.Objekt)
 
             ' With no element or no rails the check passes with the old messages cleared and
@@ -72,7 +72,7 @@ Namespace GUI.PVGenerator
                     End If
                 Next
 
-                msg_tmp = New StatusMonitor.Message(getTranslation(213686), sRafterCount, getTranslation(1120), True, 551)
+                msg_tmp = New StatusMonitor.Message(Galnelio.Language.getTranslation(213686), sRafterCount, Galnelio.Language.getTranslation(1120), True, 551)
                 objRafterCount = New StatusMonitor.Objekt(msg_tmp, StatusMonitor.Farbe.OK, StatusMonitor.Show.NOTALWAYS)
 
                 ' A count of zero adds no message, although the old one was already removed.
@@ -113,9 +113,9 @@ Namespace GUI.PVGenerator
             End If
 
             'Eurocode-Hinweis fuer IXRATEC, ausser bei Blechfalz und Kalzip
-            If TryCast(p_re.parentRoof.DachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Hersteller = Hersteller.IXRATEC _
-                AndAlso TryCast(p_re.parentRoof.DachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.BLECHFALZ _
-                AndAlso TryCast(p_re.parentRoof.DachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.KALZIPDACH Then
+            If TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Hersteller = Hersteller.IXRATEC _
+                AndAlso TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.BLECHFALZ _
+                AndAlso TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.KALZIPDACH Then
                 Dim objEurocode As New StatusMonitor.Objekt(StatusMonitor.Message.WARNUNG_RECTEC_EUROCODE, StatusMonitor.Farbe.OK, StatusMonitor.Show.ALWAYS)
                 listMessages.Add(objEurocode)
             End If
@@ -123,7 +123,7 @@ Namespace GUI.PVGenerator
             ' Messages are pushed only here, in the order collected: hook count, rail spans, hooks
             ' per square metre, Eurocode warning.
             For Each msg As StatusMonitor.Objekt In listMessages
-                StatusMonitor.Instance.push(msg)
+                StatusMonitor.Instanz.AddObjekt(msg)
             Next
 
             ' The Eurocode warning and the hook count do not change this result.

@@ -36,7 +36,7 @@ Partial Public Class UserDachZeichnung
                     objStatus = New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.KRAGARM_ZU_GROSS, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 End If
             End If
-            Me.setStatusMonitorObjekt(objStatus)
+            Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, objStatus)
         End If
 
     End Sub

@@ -253,7 +253,7 @@ Partial Public Class UserDachZeichnung
         ElseIf fehlermeldung Is Nothing Then
             ' A negative channel ID means there is no channel, so nothing is reset.
             If chanelID > -1 Then
-                Me.ResetMessageChannel(chanelID)
+                Me.ResetFehlermeldung(chanelID)
             End If
         Else
             ResetFehlermeldung(fehlermeldung, False)

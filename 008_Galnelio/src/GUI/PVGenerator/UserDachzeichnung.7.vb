@@ -29,18 +29,18 @@ Partial Public Class UserDachZeichnung
 
         ' The snapshot is taken before anything changes, so the saved history step holds the
         ' pre-update drawing.
-        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(STOEROBJEKT_GROESSE_ANEDERN, Me.Zeichenflaeche.RField.DatenDachzeichung(Me.Zeichenflaeche.Ansicht, False, True), False)
+        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(STOEROBJEKT_GROESSE_ANEDERN, Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), False)
         pvoNew.Objekttyp = pvoOld.Objekttyp
 
         ' Stays 0 when the obstacle list is Nothing, so any obstacle appearing after the update
         ' counts as a mismatch.
         anzahl = 0
         minovioCopy = New List(Of Galnelio.Dachzeichnung.Data.Dachobjekt)
-        If DirectCast(Me.Zeichenflaeche.RField, RoofElemente).ListeStoerObjekte Is Nothing = False Then
-            anzahl = DirectCast(Me.Zeichenflaeche.RField, RoofElemente).ListeStoerObjekte.Count
+        If Roof1.RoofElemente.ListeStoerObjekte Is Nothing = False Then
+            anzahl = Roof1.RoofElemente.ListeStoerObjekte.Count
         End If
 
-        daten = Me.Zeichenflaeche.DatenDachzeichunung(Me.Zeichenflaeche.Ansicht, False, True)
+        daten = CType(Roof1.getDatenDachzeichnung(Roof1.DachDaten, False, True), PVscout.Dachzeichnung.DatenDachzeichnung)
         If daten.ListeDachobjekte Is Nothing Then
             daten.ListeDachobjekte = New List(Of Galnelio.Dachzeichnung.Data.Dachobjekt)
         End If
@@ -61,7 +61,7 @@ Partial Public Class UserDachZeichnung
         RV_StoerObjekt = Nothing
 
         'Anzahl Elemente gleich?
-        If anzahl = DirectCast(Me.Zeichenflaeche.RField, RoofElemente).ListeStoerObjekte.Count Then
+        If anzahl = Roof1.RoofElemente.ListeStoerObjekte.Count Then
             statusmeldung = StatusMonitor.Message.DACHZEICHNUNG_STOEOBJEKT_PASST
             statusFarbe = StatusMonitor.Farbe.OK
         Else
@@ -90,7 +90,7 @@ Partial Public Class UserDachZeichnung
 
         ' Saved before UpdateAll and the placement so the history step holds the state before the
         ' modules were added.
-        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(MODUL_PLATZIEREN, Me.Zeichenflaeche.RField.DatenDachzeichung(Me.Zeichenflaeche.Ansicht, False, True), False)
+        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(MODUL_PLATZIEREN, Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), False)
         UpdateAll()
         Me.Zeichenflaeche.RField.DachFlaecheEineckigePalettierung(p_LinkeUntereGeneratoreckeVonObenLinksX_cm, p_LinkeUntereGeneratoreckeVonObenLinksY_cm, rows, cols, isHochkant, p_ModulVertikalAbstand_mm, False)
 
@@ -117,7 +117,7 @@ Partial Public Class UserDachZeichnung
             ResetAlleStatusMeldungen()
         End If
 
-        ShowStatusMessage(meldung)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, meldung)
     End Sub
 
     ''' <summary>
@@ -133,14 +133,14 @@ Partial Public Class UserDachZeichnung
             meldung = New StatusMonitor.Objekt(p_mesg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
         End If
 
-        ResetStatusMessage(meldung)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, meldung)
     End Sub
 
     ''' <summary>
     ''' Removes the entire status channel with this ID, not a single message.
     ''' </summary>
     Public Sub ResetFehlermeldung(ByVal p_channelId As Integer)
-        RemoveStatusChannel(GetStatusChannel(p_channelId))
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(p_channelId))
     End Sub
 
 #End Region

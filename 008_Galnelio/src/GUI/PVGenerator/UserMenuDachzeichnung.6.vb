@@ -157,7 +157,7 @@ Partial Public Class UserMenuDachzeichnung
         Me.ToolStripMenuItemPlanInformation.Enabled = True
 
         ' This restores the shading state from the last setzeSichtbarkeitVerschattung call.
-        Me.setzeStatusVerschattung(Me.m_SchattenAktiv)
+        Me.setzeSichtbarkeitVerschattung(Me.m_SchattenAktiv)
 
         ' The load profile items appear only when load profile calculation is active and the
         ' calculation type is not the static one.
