@@ -85,7 +85,7 @@ Partial Public Class UserDachZeichnung
             SM.Instanz.AddObjekt(MsgWelvotiaStatiker)
             ' The status entry is added either way. The message box only adds a visible prompt.
             If p_MsgBoxAnzeigen Then
-                MessageBox.Show(Galnelio.Sprache.Uebersetzer.Text(""), "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                MessageBox.Show(Galnelio.Sprache.Sprache.getText(""), "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
         Else
             SM.Instanz.Remove(MsgWelvotiaStatiker)

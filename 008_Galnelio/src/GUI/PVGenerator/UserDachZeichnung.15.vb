@@ -44,9 +44,9 @@ Partial Public Class UserDachZeichnung
         If DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen.Count > 0 Then
             ' Splits the one rail list by rail kind. With no rails, the list's existing rail
             ' entries are left as they are.
-            bedarfsListe.ListeQuerMontageSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.Quer)
-            bedarfsListe.ListeGrundMontageSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.Grund)
-            bedarfsListe.ListeMittelQuerSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.MonPow)
+            bedarfsListe.ListeQuerMontageSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.Querschiene)
+            bedarfsListe.ListeGrundMontageSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.Grundschiene)
+            bedarfsListe.ListeMittelQuerSchienen = Me.getSchienenFuerBedarfsliste(DirectCast(Me.Roof1.RoofElemente, RoofElemente).ListeSchienen, enumArtDerSchiene.Mittelquerschiene)
         End If
 
         ' Rafters are counted by default. The two systems below turn counting off, so the stored

@@ -36,7 +36,7 @@ Namespace GUI.PVGenerator
         ''' </summary>
         Private Sub KlemmenEinlagigFehlerhafteModuleAufVerlaengernPruefen(ByVal p_artDK As Galnelio.Typ.Dachkonstruktion, ByVal p_SchienenbreiteEindimensional_m As Decimal, ByVal DachKonstruktionenAusrichtungVertikal As Boolean, ByVal outofroof As System.Drawing.Region)
 
-            Dim dzn As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(Me.Dachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
+            Dim dzn As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(Me.Roof1.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
             ' While this stays True, the grouping below always keys modules by PositionInMM.Y.
             Dim vertikalAusrichtung As Boolean = True
 
@@ -45,7 +45,7 @@ Namespace GUI.PVGenerator
 
             ' Returns before the reset, so with no rails every module keeps its earlier
             ' MoeglicherErweiterungsbedarf. It also guards the later reads of ListeSchienen(0).
-            If Me.RoofElemente.ListeSchienen.Count <= 0 Then
+            If Me.Roof1.RoofElemente.ListeSchienen.Count <= 0 Then
                 Return
             End If
 
@@ -53,7 +53,7 @@ Namespace GUI.PVGenerator
             ' Rows are keyed by exact Double position, so modules that differ in position by any
             ' amount form separate rows. SortedList yields the rows in ascending position.
             PVreihenLUTloseKlemmen = New SortedList(Of Double, List(Of Galnelio.Dachzeichnung.Controls.PVModul))
-            For Each loseKlemme As Galnelio.Dachzeichnung.Controls.PVModul In Me.RoofElemente.ListePVModule
+            For Each loseKlemme As Galnelio.Dachzeichnung.Controls.PVModul In Me.Roof1.RoofElemente.ListePVModule
 
                 If vertikalAusrichtung = False Then
                     If PVreihenLUTloseKlemmen.ContainsKey(loseKlemme.PositionInMM.X) = False Then
@@ -73,7 +73,7 @@ Namespace GUI.PVGenerator
             'diese Schleife stößt die Nachbearbeitung an. Sie prüft die Verlängerbarkeit der PV-Module am 'freien' Ende
             For Each PVreihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In PVreihenLUTloseKlemmen.Values
                 'Bezug auf die gleiche linke Kante der PV Module der Reihe=PV reihe(0)
-                If Me.RoofElemente.ListeSchienen(0).isVertical = True Then
+                If Me.Roof1.RoofElemente.ListeSchienen(0).isVertical = True Then
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Only a module with no neighbour to its left is an open end. Inner
                         ' modules stay nichtVerlaengerbar.
@@ -158,7 +158,7 @@ Namespace GUI.PVGenerator
                             End If
                         End If
                     Next
-                ElseIf Me.RoofElemente.ListeSchienen(0).isHorizontal = True Then
+                ElseIf Me.Roof1.RoofElemente.ListeSchienen(0).isHorizontal = True Then
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' For horizontal rails, the open end is a module with nothing above it.
                         If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then

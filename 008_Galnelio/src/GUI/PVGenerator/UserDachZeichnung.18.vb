@@ -33,7 +33,7 @@ Partial Public Class UserDachZeichnung
     Private Function getModultraegerUnterModul(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As List(Of Dachzeichnung.Controls.Rail)
         Dim ret As New List(Of Dachzeichnung.Controls.Rail)
         For Each rail As Dachzeichnung.Controls.Rail In Roof1.RoofElemente1.ListeSchienen
-            If rail.ArtDerSchiene = enumArtDerSchiene.Modultraeger OrElse rail.ArtDerSchiene = enumArtDerSchiene.Normal Then
+            If rail.ArtDerSchiene = enumArtDerSchiene.Modultraeger OrElse rail.ArtDerSchiene = enumArtDerSchiene.Standard Then
                 If rail.istHorizontal Then
                     ' The rail must lie strictly inside the module's depth and must span the
                     ' module's full width. A rail that ends inside the module is not returned.
@@ -59,7 +59,7 @@ Partial Public Class UserDachZeichnung
     Private Function getGrundtraegerUnterModul(ByVal p_pvm As Galnelio.Dachzeichnung.Controls.PVModul) As List(Of Dachzeichnung.Controls.Rail)
         Dim ret As New List(Of Dachzeichnung.Controls.Rail)
         For Each rail As Dachzeichnung.Controls.Rail In Roof1.RoofElemente1.ListeSchienen
-            If rail.ArtDerSchiene = enumArtDerSchiene.Grundtraeger Then
+            If rail.ArtDerSchiene = enumArtDerSchiene.Grundschiene Then
                 If rail.istHorizontal Then
                     ' Edges that coincide count as under the module, unlike the strict test for
                     ' carrier rails.
@@ -218,7 +218,7 @@ Partial Public Class UserDachZeichnung
             ' The rail lists are read only after all fields have written their rails into
             ' RoofElemente1.
             bl.ListeQuerMontageSchienen = getSchienenFuerBedarfsliste(Me.Roof1.RoofElemente1.ListeSchienen, enumArtDerSchiene.Modultraeger)
-            bl.ListeGrundMontageSchienen = getSchienenFuerBedarfsliste(Me.Roof1.RoofElemente1.ListeSchienen, enumArtDerSchiene.Grundtraeger)
+            bl.ListeGrundMontageSchienen = getSchienenFuerBedarfsliste(Me.Roof1.RoofElemente1.ListeSchienen, enumArtDerSchiene.Grundschiene)
 
             ' Counts the rafter points flagged as module ports. This is the number of panel fixing
             ' points on the parts list.

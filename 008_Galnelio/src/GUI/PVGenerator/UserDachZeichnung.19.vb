@@ -81,7 +81,7 @@ Partial Public Class UserDachZeichnung
                     neueSchiene.ModulfeldIDList = New List(Of Integer)
                     neueSchiene.Name = "Schiene" & neueSchiene.ID
                     neueSchiene.Selected = False
-                    neueSchiene.ArtDerSchiene = Dachzeichnung.enumArtDerSchiene.Querschiene
+                    neueSchiene.ArtDerSchiene = Global.Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene
                     dicNeueSchienen.Add(neueSchiene)
                     ' r_anzStuetzen is never reset here, so the caller's count keeps growing
                     ' across rows and calls.
@@ -109,7 +109,7 @@ Partial Public Class UserDachZeichnung
                     neueSchiene.ModulfeldIDList = New List(Of Integer)
                     neueSchiene.Name = "Schiene" & neueSchiene.ID
                     neueSchiene.Selected = False
-                    neueSchiene.ArtDerSchiene = Dachzeichnung.enumArtDerSchiene.Querschiene
+                    neueSchiene.ArtDerSchiene = Global.Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene
                     dicNeueSchienen.Add(neueSchiene)
                     r_anzStuetzen += 1
                 End If

@@ -20,15 +20,15 @@ Namespace GUI.PVGenerator
 
             ' Without a mounting system, the presence of a single Aufschiene decides that the
             ' layout is two-dimensional. Otherwise only the interface type of the system decides.
-            If p_re.parentRoof.Unterkonstruktion.Gestellsystem Is Nothing Then
+            If p_re.parentRoof.DatenZeichnung.Gestellsystem Is Nothing Then
                 'gibt es aufschienen, so ist das gestell zweidimensional
                 For Each schiene As Rail In p_re.ListeSchienen
-                    If schiene.ArtDerSchiene = enumArtDerSchiene.Aufschiene Then
+                    If schiene.ArtDerSchiene = enumArtDerSchiene.OBERSCHIENE Then
                         zweidimensional = True
                         Exit For
                     End If
                 Next
-            ElseIf TypeOf p_re.parentRoof.Unterkonstruktion.Gestellsystem Is IZweidimensionalesGestell Then
+            ElseIf TypeOf p_re.parentRoof.DatenZeichnung.Gestellsystem Is IZweidimensionalesGestell Then
                 zweidimensional = True
             End If
 
@@ -36,9 +36,9 @@ Namespace GUI.PVGenerator
                 'hier die zweidimensionale spannweitenprüfung
                 Dim aufschienen As New List(Of Rail)
                 ' FindAll returns a new list, so the list created on the line above is replaced.
-                aufschienen = p_re.ListeSchienen.FindAll(Function(x) x.ArtDerSchiene = enumArtDerSchiene.Aufschiene)
+                aufschienen = p_re.ListeSchienen.FindAll(Function(x) x.ArtDerSchiene = enumArtDerSchiene.OBERSCHIENE)
                 Dim abschienen As New List(Of Rail)
-                abschienen = p_re.ListeSchienen.FindAll(Function(x) x.ArtDerSchiene = enumArtDerSchiene.Abschiene)
+                abschienen = p_re.ListeSchienen.FindAll(Function(x) x.ArtDerSchiene = enumArtDerSchiene.Unterschiene)
                 Dim maxSpannweiteAufschienen As Double = 0
                 Dim maxSpannweiteAbschienen As Double = 0
 
@@ -136,7 +136,7 @@ Namespace GUI.PVGenerator
                     ausrichtungHorizontal = False
                 End If
 
-                Dim zweiDimensionalesGestellsystem As IZweidimensionalesGestell = CType(p_re.parentRoof.Unterkonstruktion.Gestellsystem, IZweidimensionalesGestell)
+                Dim zweiDimensionalesGestellsystem As IZweidimensionalesGestell = CType(p_re.parentRoof.DatenZeichnung.Gestellsystem, IZweidimensionalesGestell)
                 ' The system's limits are divided by 100 before comparison with the measured
                 ' spans, e.g. 180 becomes 1.8.
                 Dim grenzeAufschienen As Double = CDbl(zweiDimensionalesGestellsystem.MaxSpannweite(ausrichtungHorizontal) / 100D)
@@ -207,7 +207,7 @@ Namespace GUI.PVGenerator
                     End If
                 Next
 
-                Dim eindimensionalesGestellsystem As IEindimensionalesGestellsystem = CType(p_re.parentRoof.Unterkonstruktion.Gestellsystem, IEindimensionalesGestellsystem)
+                Dim eindimensionalesGestellsystem As IEindimensionalesGestellsystem = CType(p_re.parentRoof.DatenZeichnung.Gestellsystem, IEindimensionalesGestellsystem)
 
                 Dim ausrichtungHorizontal As Boolean = True
                 ' The first rail in the list, of any kind, decides the orientation for the limit.

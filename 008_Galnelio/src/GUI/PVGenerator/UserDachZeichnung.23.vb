@@ -44,7 +44,7 @@ Namespace GUI.PVGenerator
             ' Math.Round(Qm, 2) rounds halves to even. It only shapes the displayed value.
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
-                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+                CStr(Galnelio.Sprache.Sprache.getText(550)))
             msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
             ' The comparison uses the unrounded Qm.
             If QmMessung > Qm Then
@@ -87,7 +87,7 @@ Namespace GUI.PVGenerator
             QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
-                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+                CStr(Galnelio.Sprache.Sprache.getText(550)))
             msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
             If QmMessung > Qm Then
                 meldungen.Add(msgobj)
@@ -122,7 +122,7 @@ Namespace GUI.PVGenerator
             QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
-                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+                CStr(Galnelio.Sprache.Sprache.getText(550)))
             msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
             If QmMessung > Qm Then
                 meldungen.Add(msgobj)
@@ -157,7 +157,7 @@ Namespace GUI.PVGenerator
             QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).MaxHakenProQm)
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
-                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+                CStr(Galnelio.Sprache.Sprache.getText(550)))
             msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
             If QmMessung > Qm Then
                 meldungen.Add(msgobj)
@@ -189,7 +189,7 @@ Namespace GUI.PVGenerator
                     sHaken += 1
                 End If
             Next
-            dach = DirectCast(Zeichnung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung)
+            dach = DirectCast(Zeichnung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
             ' The IXRATEC limit is looked up per roof form, so it is taken from the drawing's
@@ -197,7 +197,7 @@ Namespace GUI.PVGenerator
             QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).MaxHakenProQm(dach.Dachform))
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
-                CStr(Galnelio.Sprache.Uebersetzer.Text(550)))
+                CStr(Galnelio.Sprache.Sprache.getText(550)))
             msgobj = New StatusMonitor.Objekt(msg, StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
             If QmMessung > Qm Then
                 meldungen.Add(msgobj)

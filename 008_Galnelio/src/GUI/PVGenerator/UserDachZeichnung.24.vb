@@ -18,7 +18,7 @@ Partial Public Class UserDachZeichnung
         Next
         anzahlHaken = 0
 
-        For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In Roof1.RafterPoints
+        For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In Roof1.RoofElemente.RafterPoints
             If rafter.RafterAmDach Then
                 anzahlHaken += 1
             End If
