@@ -41,6 +41,11 @@ Partial Class UserDachZeichnung
     ''' <summary>True, solange die Dachzeichnung der aktive Navigationsschritt ist (setAktiv bis setDeaktiv).</summary>
     Private istAktiv As Boolean
 
+    ''' <summary>True, wenn der Bereich (in den Einheiten der Region) einen Teil des gesperrten Bereichs trifft; ohne gesperrten Bereich False.</summary>
+    Private Shared Function IsInDeniedArea(ByVal p_Bereich As System.Drawing.RectangleF, ByVal p_GesperrterBereich As System.Drawing.Region) As Boolean
+        Return p_GesperrterBereich IsNot Nothing AndAlso p_GesperrterBereich.IsVisible(p_Bereich)
+    End Function
+
     ''' <summary>Der Text eines Schlüssels in der eingestellten Sprache (für die Meldungen der Ansicht).</summary>
     Private Function S(ByVal p_TextKey As String) As String
         Return Global.ModPVscout.getText(p_TextKey)
