@@ -109,7 +109,7 @@ Partial Public Class UserStoerobjekt
         Me.BackColor = BildbearbeitungHelper.GalneLioFarbeMattschwarz
         Me.splitStoerobjekt.Panel2.BackColor = BildbearbeitungHelper.GalneLioFarbeMattschwarz
         Me.pnlKopf.BackColor = BildbearbeitungHelper.GalneLioFarbeMattschwarz
-        Me.grpStoerobjekte.BackColor = BildbearbeitungHelper.FarbeHintergrund
+        Me.grpStoerobjekte.BackColor = Style.Color.Allgemein.getDefaultBackColor()
 
         ' Only the direct children of the first control in Panel1 are visited; controls nested
         ' deeper keep their colours. Indexing Controls(0) throws if Panel1 has no child controls.
@@ -118,52 +118,52 @@ Partial Public Class UserStoerobjekt
             If TypeOf lb Is Galnelio.Controls.LabelDescValueUnitLanguage Then
                 ' For the composite label controls, only the inner description, value and unit
                 ' labels are coloured, not the outer control itself.
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelDescription.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelValue.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelUnit.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelDescription.ForeColor = BildbearbeitungHelper.FarbeSchrift
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelValue.ForeColor = BildbearbeitungHelper.FarbeSchrift
-                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).LabelUnit.ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labDesc.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labValue.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labUnit.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labDesc.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labValue.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescValueUnitLanguage).labUnit.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.LabelDescriptionValueUnitLanguage Then
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelDescription.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelUnit.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelValue.BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelDescription.ForeColor = BildbearbeitungHelper.FarbeSchrift
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelUnit.ForeColor = BildbearbeitungHelper.FarbeSchrift
-                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelValue.ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelDescription.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelUnit.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelValue.BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelDescription.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelUnit.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
+                DirectCast(lb, Galnelio.Controls.LabelDescriptionValueUnitLanguage).LabelValue.ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.LabelLanguage Then
-                DirectCast(lb, Galnelio.Controls.LabelLanguage).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.LabelLanguage).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.LabelLanguage).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.LabelLanguage).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.Label Then
-                DirectCast(lb, Galnelio.Controls.Label).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.Label).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.Label).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.Label).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
-                DirectCast(lb, Galnelio.Controls.TextBoxDescValueUnitLanguage).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.TextBoxDescValueUnitLanguage).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.TextBoxDescValueUnitLanguage).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.TextBoxDescValueUnitLanguage).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.TextBox Then
-                DirectCast(lb, Galnelio.Controls.TextBox).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.TextBox).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.TextBox).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.TextBox).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.ListView Then
-                DirectCast(lb, Galnelio.Controls.ListView).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.ListView).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.ListView).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.ListView).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.CheckBox Then
-                DirectCast(lb, Galnelio.Controls.CheckBox).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.CheckBox).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.CheckBox).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.CheckBox).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.ComboBox Then
-                DirectCast(lb, Galnelio.Controls.ComboBox).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.ComboBox).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.ComboBox).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.ComboBox).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is Galnelio.Controls.NumericUpDown Then
-                DirectCast(lb, Galnelio.Controls.NumericUpDown).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, Galnelio.Controls.NumericUpDown).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, Galnelio.Controls.NumericUpDown).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, Galnelio.Controls.NumericUpDown).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is System.Windows.Forms.ComboBox Then
-                DirectCast(lb, System.Windows.Forms.ComboBox).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, System.Windows.Forms.ComboBox).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, System.Windows.Forms.ComboBox).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, System.Windows.Forms.ComboBox).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is System.Windows.Forms.NumericUpDown Then
-                DirectCast(lb, System.Windows.Forms.NumericUpDown).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, System.Windows.Forms.NumericUpDown).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, System.Windows.Forms.NumericUpDown).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, System.Windows.Forms.NumericUpDown).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             ElseIf TypeOf lb Is System.Windows.Forms.TextBox Then
-                DirectCast(lb, System.Windows.Forms.TextBox).BackColor = BildbearbeitungHelper.FarbeHintergrund
-                DirectCast(lb, System.Windows.Forms.TextBox).ForeColor = BildbearbeitungHelper.FarbeSchrift
+                DirectCast(lb, System.Windows.Forms.TextBox).BackColor = Style.Color.Allgemein.getDefaultBackColor()
+                DirectCast(lb, System.Windows.Forms.TextBox).ForeColor = Style.Color.Allgemein.getDefaultForeColor()
             End If
         Next
     End Sub

@@ -7,7 +7,7 @@ Partial Class UserStoerobjekt
     Friend WithEvents picViereck As Galnelio.Controls.RadioButton.RadioButtonPicture
     Friend WithEvents labPosition As Galnelio.Controls.LabelLanguage
     Friend WithEvents labPositionDachausschnitt As Galnelio.Controls.LabelLanguage
-    Friend WithEvents labH As Galnelio.UserControls.Quicktip.TextBoxDescValueUnitLanguage
+    Friend WithEvents labH As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents flpDachobjekt As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents flpDachausschnitt As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents PanelDachobjekt As System.Windows.Forms.Panel
