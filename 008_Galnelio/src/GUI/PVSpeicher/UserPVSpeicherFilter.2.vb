@@ -46,9 +46,9 @@ Partial Public Class UserPVSpeicherFilter
         Me.istAktiv = True
         Me.comboDatenbank.DataSource = Galnelio.Typ.Datenbank.getDatenbankTyp()
         Me.initFilter()
-        Me.ladePVSpeicher()
+        Me.initPVSpeicherListe()
         Me.initHerstellerLV(Me.m_PVSpeicherListe)
-        Me.setFilter(g_projekt.PVSpeicherFilter)
+        Me.schreibeFilterWerteAufGUI(g_projekt.PVSpeicherFilter)
 
         ' Storage is offered only when a load-profile type is set and that type is not a measured
         ' profile (Messung).
@@ -85,7 +85,7 @@ Partial Public Class UserPVSpeicherFilter
         ' This is added on every activation. setDeaktiv removes it again, so the two must stay
         ' paired or ItemChecked fires more than once per check.
         AddHandler Me.lvListe.ItemChecked, AddressOf Me.lvListe_ItemChecked
-        Me.aktualisiereAnzahlPVSpeicher()
+        Me.writeAnzahlPVSpeicher()
 
         ' Exceptions from scrolling or resizing are ignored, so activation still completes.
         Try
@@ -137,7 +137,7 @@ Partial Public Class UserPVSpeicherFilter
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
         ' Only the product list is reloaded; the filter and manufacturer list are left as they
         ' are.
-        Me.ladePVSpeicher()
+        Me.initPVSpeicherListe()
     End Sub
 
     Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe

@@ -245,7 +245,7 @@ Partial Public Class UserPVSpeicherFilter
             Else
                 strPreviousFilterName = CStr(frmFilter.cmbFilterWaehlen.SelectedItem)
             End If
-            Me.m_GespeicherteFilter.setFilter(strPreviousFilterName, Me.getAktuellenFilter())
+            Me.m_GespeicherteFilter.setFilter(strPreviousFilterName, Me.getPVSpeicherFilterVonGUI())
 
             ' Saved-filter mode is switched on only after overwriting an existing filter.
             If Not frmFilter.radioVorhandenerFilter.Checked Then
@@ -255,7 +255,7 @@ Partial Public Class UserPVSpeicherFilter
             End If
 
             Me.setStatus(Me.msg_objGespeichert)
-            Me.btn_FilterLadenClearInit(strPreviousFilterName, True)
+            Me.initComboBoxPVSpeicherFilter(strPreviousFilterName, True)
         End If
 
         frmFilter.Dispose()
@@ -272,7 +272,7 @@ Partial Public Class UserPVSpeicherFilter
         AddHandler Me.cb_FilterWaehlen.SelectedIndexChanged, AddressOf Me.cb_FilterWaehlen_SelectedIndexChanged
 
         ' The filter list is persisted even when the dialog was cancelled.
-        Me.speichereFilterListe()
+        ModPVscout.writeListeFilterPVSpeicher(Me.m_GespeicherteFilter)
 
     End Sub
 
@@ -314,7 +314,7 @@ Partial Public Class UserPVSpeicherFilter
             Me.rb_GespeicherterFilter.Enabled = False
         End If
 
-        Me.speichereFilterListe()
+        ModPVscout.writeListeFilterPVSpeicher(Me.m_GespeicherteFilter)
     End Sub
 
     ''' <summary>
@@ -332,20 +332,20 @@ Partial Public Class UserPVSpeicherFilter
         ' Filters are looked up by their displayed name, so names must be unique.
         pFilter = Me.m_GespeicherteFilter.getFilter(CStr(Me.cb_FilterWaehlen.SelectedItem))
 
-        Me.setFilter(pFilter)
+        Me.schreibeFilterWerteAufGUI(pFilter)
 
     End Sub
 
     Private Sub btn_FilterReset_Click(sender As System.Object, e As System.EventArgs)
 
-        ' Passing Nothing to setFilter is how the reset is expressed.
-        setFilter(Nothing)
+        ' Passing Nothing to schreibeFilterWerteAufGUI is how the reset is expressed.
+        schreibeFilterWerteAufGUI(Nothing)
 
     End Sub
 
     Private Sub btn_AuswahlKeine_Click(sender As Object, e As EventArgs)
 
-        Me.setRadioBtns(False)
+        Me.toggleCheckedPVSpeicher(False)
 
     End Sub
 

@@ -11,7 +11,7 @@ Partial Public Class UserPVSpeicherFilter
 
     Private Sub btn_AuswahlAlle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Me.ListView_AuswaehlenAlleElemente(True)
+        Me.toggleCheckedPVSpeicher(True)
 
     End Sub
 
