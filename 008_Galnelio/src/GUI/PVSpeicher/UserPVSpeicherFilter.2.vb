@@ -59,7 +59,7 @@ Partial Public Class UserPVSpeicherFilter
         ' With integrated storage, the filter is reset and the panels are hidden. The list is
         ' re-enabled only if extra storage is allowed, storage is offered and not locked.
         If isSpeicherIntegriert() Then
-            Me.resetFilter()
+            Me.schreibeFilterWerteAufGUI(Nothing)
             Me.pan_Datenbanken.Visible = False
             Me.pan_Aktuell.Visible = False
             Me.labAnzahlPVSpeicher.Visible = False

@@ -17,13 +17,13 @@ Partial Public Class UserPVSpeicherFilter
 
     Private Sub btn_AkkuBerechnen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Auslegung_berechnen()
+        starteAkkuBerechnung()
 
     End Sub
 
 
     Private Sub btn_FilterAnwenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.AktuellenFilterAuslesen()
+        Me.filterNachPVSpeicherfilterAufGUI()
     End Sub
 
 
