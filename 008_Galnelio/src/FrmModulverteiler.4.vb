@@ -39,7 +39,7 @@ Partial Public Class FrmModulverteiler
 #Region " click "
 
     Private Sub buEditNichtEigeneModul_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.setzeButtonsOverview(False)
+        Me.enableOverviewButtons(False)
         If Me.m_ModulverteilerListMelvaTo Is Nothing OrElse Me.lvListeCopy.SelectedItems(0) Is Nothing Then
             Me.m_aktuelzuEditierenderModulverteiler = Nothing
             Return
@@ -47,7 +47,7 @@ Partial Public Class FrmModulverteiler
             For Each modul As Galnelio.Artikel.Modulverteiler In Me.m_ModulverteilerListMelvaTo
                 If String.Equals(modul.Bezeichnung, Me.lvListeCopy.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(modul.Id.ToString(), Me.lvListeCopy.SelectedItems(0).SubItems(2).Text) Then
                     Me.m_aktuelzuEditierenderModulverteiler = modul
-                    Me.editierenModulverteiler(modul)
+                    Me.schreibeWerte(modul)
                     Me.toolTextLabel.Text = "STR_ModulBearbeitungfehlgeschlagen"
                     Me.m_aktuelzuEditierenderModulverteiler = Nothing
                     Return
@@ -170,7 +170,7 @@ Partial Public Class FrmModulverteiler
                 Me.setStatus(Me.m_toString("STR_ModulverteilerImportiert"))
             Next
         End If
-        Me.aktualisiereListen()
+        Me.fillListViews()
     End Sub
 
     Protected Sub lvListeImportExport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -196,9 +196,9 @@ Partial Public Class FrmModulverteiler
     Protected Sub lvListeOverview_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Not Me.buEditNichtEigeneModul Is Nothing AndAlso Not Me.buDeleteNichtEigeneModule Is Nothing AndAlso Not Me.pOverview Is Nothing Then
             If Me.lvListeOverview.SelectedItems.Count > 0 Then
-                Me.setzeButtonsOverview(True)
+                Me.enableOverviewButtons(True)
             Else
-                Me.setzeButtonsOverview(False)
+                Me.enableOverviewButtons(False)
             End If
         End If
     End Sub

@@ -196,7 +196,7 @@ Partial Public Class FrmModulverteiler
                     End If
 
                     ' Rebuild the list view from the changed list so the new copy appears.
-                    Me.fuelleModulverteilerListe()
+                    Me.fillListViews()
                     ' Leave at once after the Add. The list being enumerated has just changed, and
                     ' continuing the For Each would fail.
                     Exit Sub
@@ -236,7 +236,7 @@ Partial Public Class FrmModulverteiler
                     ' removed entry stays on display.
                     If mW.Equals(Me.m_aktuelzuEditierenderModulverteiler) Then
                         Me.m_aktuelzuEditierenderModulverteiler = Nothing
-                        Me.zeigeModulverteiler(Nothing)
+                        Me.schreibeWerte(Nothing)
                     End If
 
                     Me.m_ModulverteilerListBenutzer.Remove(mW)
@@ -249,7 +249,7 @@ Partial Public Class FrmModulverteiler
                     End If
 
                     ''cleans the list after deleting the moudlvrteiler
-                    Me.fuelleModulverteilerListe()
+                    Me.fillListViews()
                     ' Leave at once after the Remove. The list being enumerated has just changed,
                     ' and continuing the For Each would fail.
                     Exit Sub

@@ -24,11 +24,11 @@ Partial Public Class FrmModulverteiler
     End Sub
 
     Private Sub buNewClose_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.schliessen()
+        Me.Close()
     End Sub
 
     Private Sub buSave_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Me.checkEingaben() Then
+        If Me.checkName() Then
             ' The status is reset before saving so that only this save's message is shown.
             Me.resetStatus()
             Dim z_benutzerModul As Artikel.Modulverteiler = Me.getBenutzerModulverteiler()
@@ -60,7 +60,7 @@ Partial Public Class FrmModulverteiler
                         Me.schreibeWerte(Nothing)
                     End If
                 End If
-                Me.aktualisiereAnsicht()
+                Me.fillListViews()
             End If
         End If
     End Sub
