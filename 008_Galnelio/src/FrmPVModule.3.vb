@@ -158,7 +158,7 @@ Partial Public Class FrmPVModule
                     RaiseEvent schreibePVModuleListeInBenutzerDatenbank(Me, m_PVModuleListBenutzer)
                     setStatus(m_toString.Invoke("12-121-0137"))
                 End If
-                aktualisiereListe()
+                fillListViews()
                 Exit Sub
             End If
         Next
@@ -203,7 +203,7 @@ Partial Public Class FrmPVModule
                 If Me.m_PVModuleListBenutzer IsNot Nothing Then
                     RaiseEvent schreibePVModuleListeInBenutzerDatenbank(Me, m_PVModuleListBenutzer)
                 End If
-                aktualisiereListe()
+                fillListViews()
                 Exit Sub
             End If
         Next
