@@ -97,7 +97,7 @@ Partial Public Class UserPVSpeicherErgebnis
                                 verschaltung_item.setHaeufigkeit(Path.Combine(Application.StartupPath, ServerHaeufigkeit.FOLDER) & "" & CStr(index), _
                                                  kombination.m_listVerschaltungenWieOft(i), m_index + 1, i + 1)
 
-                                Me.setzeModulverteilung(kombination.getVerschaltungen(False).Item(i), verschaltung_item)
+                                Me.doPaintVerschaltung(kombination.getVerschaltungen(False).Item(i), verschaltung_item)
 
                                 Me.pnlVerschaltungen.Controls.Add(verschaltung_item)
                                 Me.pnlVerschaltungen.Width = m_item_sizeX
