@@ -47,13 +47,13 @@ Partial Public Class UserDachZeichnung
         ' unchanged.
         If Not Me.PDatenDachzeichnung Is Nothing Then
 
-            If Not Me.PDatenDachzeichnung.ListeRafterPoints Is Nothing Then
+            If Not Me.Roof1.RoofElemente.RafterPoints Is Nothing Then
 
                 If Not StatikModulfelder Is Nothing Then
 
-                    If Not PDatenDachzeichnung.ListeSchienen Is Nothing Then
+                    If Not Me.Roof1.RoofElemente.ListeSchienen Is Nothing Then
 
-                        If PDatenDachzeichnung.ListeSchienen.Count > 0 Then
+                        If Me.Roof1.RoofElemente.ListeSchienen.Count > 0 Then
 
                             ' A single field receives every rail and rafter point without the
                             ' position test.
@@ -61,7 +61,7 @@ Partial Public Class UserDachZeichnung
 
                                 For Each tmp In StatikModulfelder
 
-                                    tmp.setzeGestellsystemInModulfeld(PDatenDachzeichnung.ListeSchienen, PDatenDachzeichnung.ListeRafterPoints)
+                                    tmp.setzeGestellsystemInModulfeld(Me.Roof1.RoofElemente.ListeSchienen, Me.Roof1.RoofElemente.RafterPoints)
 
                                 Next
 
@@ -76,7 +76,7 @@ Partial Public Class UserDachZeichnung
                                         Dim ListeRailsInFeld As List(Of Galnelio.Dachzeichnung.Controls.Rail) = New List(Of Galnelio.Dachzeichnung.Controls.Rail)
                                         Dim ListeRafterPointInFeld As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint) = New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
 
-                                        For Each rail In Me.PDatenDachzeichnung.ListeSchienen
+                                        For Each rail In Me.Roof1.RoofElemente.ListeSchienen
 
 
                                             ' A rail belongs to a field when its centre point lies
@@ -92,7 +92,7 @@ Partial Public Class UserDachZeichnung
 
                                                     ListeRailsInFeld.Add(rail)
 
-                                                    For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In PDatenDachzeichnung.ListeRafterPoints
+                                                    For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In Me.Roof1.RoofElemente.RafterPoints
 
                                                         ' Rafter points are taken from the box spanned by
                                                         ' the rail's R1 and R2, edges included. This only
@@ -128,7 +128,7 @@ Partial Public Class UserDachZeichnung
 
                                         ' Fields that are not static always receive the full
                                         ' lists.
-                                        tmp.setzeGestellsystemInModulfeld(PDatenDachzeichnung.ListeSchienen, PDatenDachzeichnung.ListeRafterPoints)
+                                        tmp.setzeGestellsystemInModulfeld(Me.Roof1.RoofElemente.ListeSchienen, Me.Roof1.RoofElemente.RafterPoints)
                                     End If
 
 
@@ -177,14 +177,14 @@ Partial Public Class UserDachZeichnung
     Private Sub doRaiseEventIShadyAnzahlChanged()
 
         ' Without rafter points, zero is reported and the shading objects are not queried.
-        If PDachzeichnungChangingListHistorieAktuell.ListeRafterPoints Is Nothing Then
+        If Me.Roof1.RoofElemente.RafterPoints Is Nothing Then
 
             RaiseEvent eventIShadyAnzahlChanged(0)
 
 
         Else
 
-            Dim _listISHAdy As List(Of Verschattung.IShady) = Me.PDachzeichnungChangingListHistorieAktuell.getAllIShady(Me.inWork)
+            Dim _listISHAdy As List(Of Verschattung.IShady) = Me.Roof1.RoofElemente.getAllIShady(Me.inWork)
 
             Dim anzahlISHADY As Integer = 0
 
@@ -214,19 +214,19 @@ Partial Public Class UserDachZeichnung
 
         ' The snapshot is stored before the object is added, so this placement can be undone as
         ' its own step.
-        Me.DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.STOEROBJEKT_PLATZIEREN, DirectCast(Me.PDachzeichnungChangingListHistorieAktuell.Clone(Me.PDatenDachzeichnung, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung), False)
+        Me.DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.STOEROBJEKT_PLATZIEREN, Me.Roof1.Zeichnung.toDatenDachzeichnung(Me.Roof1.DachDaten, False, True), False)
 
         ' The obstruction count is taken before the update; an unchanged count afterwards means
         ' the object was not placed.
         anzahlStörObjektpositionMarker = 0
 
-        If Not Me.PDachzeichnungChangingListHistorieAktuell.ListeStoerObjekte Is Nothing Then
-            anzahlStörObjektpositionMarker = Me.PDachzeichnungChangingListHistorieAktuell.ListeStoerObjekte.Count
+        If Not Me.Roof1.RoofElemente.ListeStoerObjekte Is Nothing Then
+            anzahlStörObjektpositionMarker = Me.Roof1.RoofElemente.ListeStoerObjekte.Count
         End If
 
         ' The object is added to a clone and the clone is then applied to the current history
         ' drawing.
-        _datenDachzeichnung = DirectCast(Me.CloneDatenDachzeichnung(Me.PDatenDachzeichnung, False, True), PVscout.Dachzeichnung.DatenDachzeichnung)
+        _datenDachzeichnung = DirectCast(Me.Roof1.getDatenDachzeichnung(Me.Roof1.DachDaten, False, True), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         If _datenDachzeichnung.ListeDachobjekte Is Nothing Then
             _datenDachzeichnung.ListeDachobjekte = New List(Of Galnelio.Dachzeichnung.Data.Dachobjekt)
@@ -237,13 +237,13 @@ Partial Public Class UserDachZeichnung
         ' before the drawing is updated.
         RaiseEvent eventDachobjektAnzahlChanged(_datenDachzeichnung.ListeDachobjekte.Count())
 
-        Me.PDachzeichnungChangingListHistorieAktuell.aktualisiereDachzeichnung(_datenDachzeichnung, True, True, True)
+        Me.Roof1.importDatenAusDatenDachzeichnung(_datenDachzeichnung)
 
         Me.doRaiseEventIShadyAnzahlChanged()
 
         _FarbepositionMarker = Nothing
 
-        If anzahlStörObjektpositionMarker = Me.PDachzeichnungChangingListHistorieAktuell.ListeStoerObjekte.Count Then
+        If anzahlStörObjektpositionMarker = Me.Roof1.RoofElemente.ListeStoerObjekte.Count Then
             _message = Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_STOEROBJEKT_PASSTNICHT
             _ImgFarbe = Galnelio.Controls.StatusMonitor.Farbe.NOTOK
         Else
