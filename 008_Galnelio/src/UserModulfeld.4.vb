@@ -56,17 +56,17 @@ Partial Public Class UserModulfeld
     Friend Sub buOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         Me.Cursor = Cursors.WaitCursor
 
-        ' The mode is set back to Normal before the margins and layout are applied.
-        If CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus <> Galnelio.Dachzeichnung.enumDachModus.Normal Then
-            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Modus = Galnelio.Dachzeichnung.enumDachModus.Normal
+        ' The mode is set back to the module layer (ModulEbene) before the margins and layout are applied.
+        If CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.DachModus <> Galnelio.Dachzeichnung.enumDachModus.ModulEbene Then
+            CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.DachModus = Galnelio.Dachzeichnung.enumDachModus.ModulEbene
         End If
 
-        ' Belegung takes the input divided by 100 as Single, while Vorschau takes it unscaled as
-        ' Integer. For example, 35 becomes 0.35 here and 35 in Vorschau.
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
+        ' The drawing takes the input in cm as Single (RandX_cm), while Vorschau takes it as
+        ' Integer. For example, 35 is 35 cm in both.
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandUnten_cm = CSng(muFeldUnten.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandOben_cm = CSng(muFeldOben.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandRechts_cm = CSng(muFeldrechts.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandLinks_cm = CSng(muFeldLinks.Value)
 
         ' CInt rounds halves to the nearest even number, so 12.5 becomes 12 and 13.5 becomes 14.
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
@@ -88,7 +88,7 @@ Partial Public Class UserModulfeld
 
         ' Redrawing runs last so it picks up the new margins and the refreshed modules.
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.Neuzeichnen()
 
         Me.Cursor = Cursors.Default
 
@@ -101,10 +101,10 @@ Partial Public Class UserModulfeld
     Friend Sub btnRandUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
 
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandUnten = CSng(muFeldUnten.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandOben = CSng(muFeldOben.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandRechts = CSng(muFeldrechts.Value / 100D)
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.RandLinks = CSng(muFeldLinks.Value / 100D)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandUnten_cm = CSng(muFeldUnten.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandOben_cm = CSng(muFeldOben.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandRechts_cm = CSng(muFeldrechts.Value)
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.RandLinks_cm = CSng(muFeldLinks.Value)
 
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandUnten = CInt(muFeldUnten.Value)
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandOben = CInt(muFeldOben.Value)
@@ -112,7 +112,7 @@ Partial Public Class UserModulfeld
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Vorschau.RandLinks = CInt(muFeldLinks.Value)
 
         CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Aktualisieren()
-        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).UserDachModule.Belegung.Neuzeichnen()
+        CType(CType(myParentForm, FrmMain).MainFrame.getActiveUserDachZeichnung(), GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente.Neuzeichnen()
 
         Me.Cursor = Cursors.Default
 
