@@ -149,8 +149,8 @@ Partial Public Class FrmPVModule
 	''' speichert das bearbeitete PV-Modul in der Benutzerdatenbank
 	''' </summary>
 	Private Sub buSave_Click(sender As Object, e As EventArgs)
-		If checkPVModul() Then
-			Dim modul As PVModul = Me.PVModul
+		If checkPflichteingaben() Then
+			Dim modul As PVModul = Me.getBenutzerPVModul()
 
 			' The handlers are copied once, so the check for Nothing and the later calls use the
 			' same delegates.
@@ -163,7 +163,7 @@ Partial Public Class FrmPVModule
 			If eventhandlerModuleListe Is Nothing Then
 				Me.setStatus(membersprache.getString(60450))
 			Else
-				If Me.checkPVModul Then
+				If Me.checkPflichteingaben Then
 
 					' The new module is added and the previously selected one removed, so the list
 					' keeps one entry for the edited module.
