@@ -242,7 +242,7 @@ Partial Public Class UserDachZeichnung
 
             ' inWork is False during the redraw and True afterwards, whatever it was before.
             inWork = False
-            Me.AktualisiereZeichnung()
+            Me.aktualisiereDarstellung()
             inWork = True
 
             Me.PruefeModulfelder(Me.Dach.RoofElemente)

@@ -80,9 +80,18 @@ Partial Public Class UserMenuDachzeichnung
         ' Copies the enabled state of the menu buttons into the roof element's context menu, but
         ' only when the drawing control exists.
         If CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1 IsNot Nothing Then
-            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddQuer.Enabled)
-            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElement, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddLaengs.Enabled)
+            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddQuer.Enabled)
+            Me.changeMenuEntryEnabled(CType(CType(CType(Me.ParentForm, FrmMain).MainFrame, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).ContextMenu, "", Me.menuItemModulAddLaengs.Enabled)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Sperrt Zurück und Vor für die Gestellsystemansicht; ihre gemerkten Zustände
+    ''' (m_warHistoryBackAktiv/m_warHistoryPreAktiv) stellt die Modulansicht wieder her.
+    ''' </summary>
+    Private Sub deaktiviereHistoryButtons()
+        Me.menuItemHistoryBack.Enabled = False
+        Me.menuItemHistoryPre.Enabled = False
     End Sub
 
     Private Sub changeMenuEntryEnabled(ByRef p_Menu As WinForms.ContextMenu, ByVal p_Name As String, ByVal p_Enabled As Boolean)
@@ -125,7 +134,7 @@ Partial Public Class UserMenuDachzeichnung
 
     Private Sub menuItemLabAnbauen_EnabledChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
         ' The count box always follows the enabled state of its button.
-        Me.menuItemLabAnbauenAnzahl.Enabled = Me.menuItemLabAnbauen.Enabled
+        Me.menuItemModuleAnbauenAnzahl.Enabled = Me.menuItemLabAnbauen.Enabled
     End Sub
 
     Private Sub doRaiseEventMonatsschatten(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_Monat As Integer)
