@@ -25,7 +25,7 @@ Partial Public Class UserDachZeichnung
 
         Dim sparrenZaehlen As Boolean
         Dim anzahlSparren As Integer
-        Dim sparrenpunkt As RafterPoint
+        Dim sparrenpunkt As Galnelio.Dachzeichnung.Controls.RafterPoint
 
         Dim modulfeld1 As Galnelio.Dachzeichnung.Data.Modulfield
         Dim modulspalten As StatischesModulfeldAluGrid

@@ -174,7 +174,7 @@ Partial Public Class UserDachZeichnung
 
     Private Sub roof1_eventGestellsystemSchienenVerlaengern(ByVal p_sender As Object, ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_ModulUnterMaus As Dachzeichnung.Controls.PVModul)
         Dim ret As Boolean = True
-        Dim bl As BedarfsListe.BedarfsListe
+        Dim bl As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
         Dim mf As IModulFeld = Nothing
 
         Me.inWork = True
@@ -206,7 +206,7 @@ Partial Public Class UserDachZeichnung
             Me.Roof1.RoofElemente1.RafterPoints.Clear()
 
             '0. Liste Erstellen
-            bl = New BedarfsListe.BedarfsListe()
+            bl = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
 
             For Each modf As IModulFeld In Me.StatikModulfelder
                 modf.setzeGestellsystemInRoofelemente(Me.Roof1.RoofElemente1, bl)

@@ -147,8 +147,8 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Private Sub erstelleBedarfsListeAufstaenderung(ByVal p_DatenZ As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_AnzStuetzen As Integer)
         Dim _Bedarfsliste As New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
-        _Bedarfsliste.AnzahlStuetzen = p_AnzStuetzen
-        _Bedarfsliste.AnzahlDachhaken = p_DatenZ.ListeDachhaken.Count
+        _Bedarfsliste.AnzahlAufstaenderungsStuetzen_St = p_AnzStuetzen
+        _Bedarfsliste.AnzahlBefestigungsmittel_St = p_DatenZ.ListeDachhaken.Count
         CType(Me.Projekt.DatenDachzeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).BedarfsListeAufstaenderung = _Bedarfsliste
     End Sub
 
