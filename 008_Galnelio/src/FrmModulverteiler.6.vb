@@ -108,7 +108,7 @@ Partial Public Class FrmModulverteiler
             Me.txtpreis.Text = String.Empty
         Else
             With p_zuEditierenderModulverteiler
-                Me.txtBezeichnung.Text = p_zuEditierenderModulverteiler.Bezeichnung
+                Me.txtBezeichnung.Text = p_zuEditierenderModulverteiler.Bezeichnung.ToString()
                 Me.txtHerstellername.Text = Artikeltext_hersteller(p_zuEditierenderModulverteiler.Artikeltext)
                 Me.txtTyp.Text = Artikeltext_typ(p_zuEditierenderModulverteiler.Artikeltext)
                 Me.txtHoehe.Text = DB_String(.Hoehe)

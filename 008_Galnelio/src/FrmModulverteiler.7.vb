@@ -16,16 +16,16 @@ Partial Public Class FrmModulverteiler
             m_ModulverteilerListBenutzer.Count > 0 Then
             For Each tmpListModulverteiler In m_ModulverteilerListBenutzer
                 Call Debug.Print(tmpListModulverteiler.Name & ": " & p_BenutzerModul.Name)
-                Call Debug.Print(tmpListModulverteiler.Beschreibung.DE & ": " & p_BenutzerModul.Bezeichnung.ToString())
-                Call Debug.Print(tmpListModulverteiler.Beschreibung.EN & ": " & p_BenutzerModul.Bezeichnung.ToString())
+                Call Debug.Print(tmpListModulverteiler.Bezeichnung.Beschreibung_de_DE & ": " & p_BenutzerModul.Bezeichnung.ToString())
+                Call Debug.Print(tmpListModulverteiler.Bezeichnung.Beschreibung_en_GB & ": " & p_BenutzerModul.Bezeichnung.ToString())
                 ' Duplicate only when the name matches and the Bezeichnung equals either the
                 ' German or the English description. The comparison is ordinal and case-sensitive.
                 If String.Equals(tmpListModulverteiler.Name, p_BenutzerModul.Name) Then
-                    If String.Equals(tmpListModulverteiler.Beschreibung.DE, p_BenutzerModul.Bezeichnung.ToString()) Then
+                    If String.Equals(tmpListModulverteiler.Bezeichnung.Beschreibung_de_DE, p_BenutzerModul.Bezeichnung.ToString()) Then
                         ' Nothing resets the flag, so the loop keeps running and any later match
                         ' leaves it True.
                         istDoppelt = True
-                    ElseIf String.Equals(tmpListModulverteiler.Beschreibung.EN, p_BenutzerModul.Bezeichnung.ToString()) Then
+                    ElseIf String.Equals(tmpListModulverteiler.Bezeichnung.Beschreibung_en_GB, p_BenutzerModul.Bezeichnung.ToString()) Then
                         istDoppelt = True
                     End If
                 End If
