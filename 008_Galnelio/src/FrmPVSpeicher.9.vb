@@ -20,7 +20,7 @@ Partial Public Class FrmPVSpeicher
         ' With no unit under edit, a new one is created. Outside the new-search mode it starts
         ' with an empty inverter list.
         If m_aktuelzuEditierendesPVSpeicher Is Nothing Then
-            m_aktuelzuEditierendesPVSpeicher = Me.ErzeugeNeuenPvSpeicher()
+            m_aktuelzuEditierendesPVSpeicher = Me.getBenutzerPVspeicher()
             If Not btn_neueSuche.Checked Then
                 m_aktuelzuEditierendesPVSpeicher.KombinierbareWechselrichter = _
                 New List(Of String)
