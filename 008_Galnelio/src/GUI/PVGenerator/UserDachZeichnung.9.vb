@@ -113,9 +113,9 @@ Partial Public Class UserDachZeichnung
         If p_ModulmontageHochkant Then
             ' Needs ParentForm to be a FrmMain whose aktuellerFrame is a UserMainFrame. Otherwise
             ' the casts throw. The result follows the menu checkbox for the given orientation.
-            r_moeglich = CType(CType(Me.ParentForm, FrmMain).aktuellerFrame, UserMainFrame).menuUserDachzeichnung.chkHochkant.Checked
+            r_moeglich = CType(Me.ParentForm, FrmMain).MainFrame.menuUserDachzeichnung.chkHochkant.Checked
         Else
-            r_moeglich = CType(CType(Me.ParentForm, FrmMain).aktuellerFrame, UserMainFrame).menuUserDachzeichnung.chkQuer.Checked
+            r_moeglich = CType(Me.ParentForm, FrmMain).MainFrame.menuUserDachzeichnung.chkQuer.Checked
         End If
     End Sub
 #End Region
