@@ -292,15 +292,15 @@ Partial Public Class UserGeneratorDaten
     ''' reported by the two functions below.
     ''' </summary>
     Public Function getBlitzschutz() As Boolean
-        Return Me.upBlitzschutz.rbpWithBlitzschutz.Checked
+        Return Me.upBlitzschutz.rdbBlitzschutz.Checked
     End Function
 
     Public Function getBlitzschutzTyp2() As Object
-        Return Me.upBlitzschutz.rbpWithBlitzschutzTyp2.Checked
+        Return Me.upBlitzschutz.rdbBlitzschutzTyp2.Checked
     End Function
 
     Public Function getUessTyp2() As Object
-        Return Me.upBlitzschutz.rbpWithUeberspannungsTyp2.Checked
+        Return Me.upBlitzschutz.rdbUessTyp2.Checked
     End Function
 
 #End Region
