@@ -25,7 +25,7 @@ Namespace GUI.PVGenerator
             ' roof.
             sFlaeche = 0
             For Each MfStat In StatikModulfelder
-                sFlaeche += MfStat.Flaeche
+                sFlaeche += MfStat.GeneratorFlaeche_m2
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
@@ -67,7 +67,7 @@ Namespace GUI.PVGenerator
 
             sFlaeche = 0
             For Each MfStat In StatikModulfelder
-                sFlaeche += MfStat.Flaeche
+                sFlaeche += MfStat.GeneratorFlaeche_m2
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
@@ -108,7 +108,7 @@ Namespace GUI.PVGenerator
 
             sFlaeche = 0
             For Each MfStat In StatikModulfelder
-                sFlaeche += MfStat.Flaeche
+                sFlaeche += MfStat.GeneratorFlaeche_m2
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
@@ -143,7 +143,7 @@ Namespace GUI.PVGenerator
 
             sFlaeche = 0
             For Each MfStat In StatikModulfelder
-                sFlaeche += MfStat.Flaeche
+                sFlaeche += MfStat.GeneratorFlaeche_m2
             Next
             sHaken = 0
             ' Anzahl Rafterpoints
@@ -180,7 +180,7 @@ Namespace GUI.PVGenerator
 
             sFlaeche = 0
             For Each MfStat In StatikModulfelder
-                sFlaeche += MfStat.Flaeche
+                sFlaeche += MfStat.GeneratorFlaeche_m2
             Next
             sHaken = 0
             ' Anzahl Rafterpoints

@@ -14,7 +14,7 @@ Partial Public Class UserDachZeichnung
         Dim modulflaecheQm As Double = 0
 
         For Each statikfeld As PVscout.Gestellsystem.StatischesModulfeld In StatikModulfelder
-            modulflaecheQm += statikfeld.Modulflaeche
+            modulflaecheQm += statikfeld.GeneratorFlaeche_m2
         Next
         anzahlHaken = 0
 

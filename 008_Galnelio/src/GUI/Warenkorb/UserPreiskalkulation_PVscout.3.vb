@@ -46,16 +46,16 @@ Partial Public Class UserPreiskalkulation_PVscout
             End If
 
             'Haken
-            Dim haken As Calnovia.Artikel.Haken = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Haken, Calnovia.Artikel.Haken)
+            Dim haken As Calnovia.Artikel.Haken = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken)
             If haken IsNot Nothing Then
                 Dim neuerHaken As Calnovia.Artikel.Haken = DirectCast(ModDatenbankCalnovia.getDatabaseHakenCalnovia(haken.Artikelnummer), Calnovia.Artikel.Haken)
                 If neuerHaken IsNot Nothing AndAlso neuerHaken.Preis <> haken.Preis Then
                     ' The hook is kept both on BasisGestellsystem and on the Calnovia rack. Each
                     ' one gets its own Clone() of the catalogue hook so that both carry the new
                     ' price.
-                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Haken = neuerHaken.Clone()
+                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken = neuerHaken.Clone()
                     If CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia) IsNot Nothing Then
-                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Haken = neuerHaken.Clone()
+                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Befestigungsmittel = neuerHaken.Clone()
                     End If
                 End If
             End If
@@ -75,23 +75,23 @@ Partial Public Class UserPreiskalkulation_PVscout
             End If
 
             ' Schraube
-            Dim schraube As Calnovia.Artikel.Schraube = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schraube, Calnovia.Artikel.Schraube)
+            Dim schraube As Calnovia.Artikel.Schraube = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Holzschraube, Calnovia.Artikel.Schraube)
             If schraube IsNot Nothing Then
                 Dim neueSchraube As Calnovia.Artikel.Schraube = DirectCast(ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(schraube.Artikelnummer), Calnovia.Artikel.Schraube)
                 If neueSchraube IsNot Nothing AndAlso neueSchraube.Preis <> schraube.Preis Then
                     ' Besides BasisGestellsystem, the screw is mirrored into a field that depends
-                    ' on the rack type. Aufstaenderung uses EtageSchraube1, KlemmsystemEinlagig
-                    ' uses Schraube and ZweilaigigesKlemmsystem uses EtageSchraube.
-                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schraube = neueSchraube.Clone()
+                    ' on the rack type: the Holzschraube of Aufstaenderung, KlemmsystemEinlagig or
+                    ' ZweilaigigesKlemmsystem.
+                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Holzschraube = neueSchraube.Clone()
                     If TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo Then
                     ElseIf TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo Then
                     ElseIf TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.BasisGestellsystem Then
                     ElseIf TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.Aufstaenderung Then
-                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.Aufstaenderung).EtageSchraube1 = neueSchraube.Clone()
+                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.Aufstaenderung).Holzschraube = neueSchraube.Clone()
                     ElseIf TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig Then
-                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig).Schraube = neueSchraube.Clone()
+                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig).Holzschraube = neueSchraube.Clone()
                     ElseIf TypeOf datenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem Then
-                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem).EtageSchraube = neueSchraube.Clone()
+                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem).Holzschraube = neueSchraube.Clone()
                     End If
                 End If
             End If
