@@ -270,12 +270,12 @@ Partial Public Class UserDachZeichnung
 
     Private Sub buModuleAddQuerr_Click(sender As Object, e As EventArgs)
         Try
-            ' The waiting status is set before the row is added and cleared only after AddModulRow
+            ' The waiting status is set before the row is added and cleared only after AddModulQuerOderLaengs
             ' returns.
             RaiseEvent eventWaitingStatusChanged(True)
             setProjektGeaendert()
 
-            Roof1.Zeichnung.AddModulRow(False, Nothing, -1.0F)
+            Roof1.AddModulQuerOderLaengs(False)
 
 
             RaiseEvent eventWaitingStatusChanged(False)
@@ -288,7 +288,7 @@ Partial Public Class UserDachZeichnung
         Try
             RaiseEvent eventWaitingStatusChanged(True)
             setProjektGeaendert()
-            Roof1.Zeichnung.AddModulRow(True, Nothing, -1.0F)
+            Roof1.AddModulQuerOderLaengs(True)
 
             RaiseEvent eventWaitingStatusChanged(False)
         Catch ex As Exception
