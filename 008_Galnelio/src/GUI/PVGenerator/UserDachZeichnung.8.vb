@@ -133,6 +133,11 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventUserDachzeichnungVerlaufHatSichGeaendert(Me, New EventArgs, listDatenDachzeichnungVor.Count > 0, listDatenDachzeichnungZurueck.Count > 0)
     End Sub
 
+    ''' <summary>Legt vor einer Aenderung der Belegung einen Rueckgaengig-Schritt mit dem jetzigen Stand des Dachs an.</summary>
+    Private Sub speicherSnapShot()
+        DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck(Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_PLATZIEREN, CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung))
+    End Sub
+
 #End Region 'Verlauf
 
 #Region "Roof1"
@@ -248,7 +253,7 @@ Partial Public Class UserDachZeichnung
         ElseIf fehlermeldung Is Nothing Then
             ' A negative channel ID means there is no channel, so nothing is reset.
             If chanelID > -1 Then
-                Me.ResetMessageChannel(chanelID)
+                Me.ResetFehlermeldung(chanelID)
             End If
         Else
             ResetFehlermeldung(fehlermeldung, False)
@@ -265,12 +270,12 @@ Partial Public Class UserDachZeichnung
 
     Private Sub buModuleAddQuerr_Click(sender As Object, e As EventArgs)
         Try
-            ' The waiting status is set before the row is added and cleared only after AddModulRow
+            ' The waiting status is set before the row is added and cleared only after AddModulQuerOderLaengs
             ' returns.
             RaiseEvent eventWaitingStatusChanged(True)
             setProjektGeaendert()
 
-            Roof1.Zeichnung.AddModulRow(False, Nothing, -1.0F)
+            Roof1.AddModulQuerOderLaengs(False)
 
 
             RaiseEvent eventWaitingStatusChanged(False)
@@ -283,7 +288,7 @@ Partial Public Class UserDachZeichnung
         Try
             RaiseEvent eventWaitingStatusChanged(True)
             setProjektGeaendert()
-            Roof1.Zeichnung.AddModulRow(True, Nothing, -1.0F)
+            Roof1.AddModulQuerOderLaengs(True)
 
             RaiseEvent eventWaitingStatusChanged(False)
         Catch ex As Exception

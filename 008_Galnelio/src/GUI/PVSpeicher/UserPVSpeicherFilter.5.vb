@@ -11,19 +11,19 @@ Partial Public Class UserPVSpeicherFilter
 
     Private Sub btn_AuswahlAlle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Me.ListView_AuswaehlenAlleElemente(True)
+        Me.toggleCheckedPVSpeicher(True)
 
     End Sub
 
     Private Sub btn_AkkuBerechnen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Auslegung_berechnen()
+        starteAkkuBerechnung()
 
     End Sub
 
 
     Private Sub btn_FilterAnwenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.AktuellenFilterAuslesen()
+        Me.filterNachPVSpeicherfilterAufGUI()
     End Sub
 
 
