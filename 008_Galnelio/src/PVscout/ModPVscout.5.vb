@@ -41,9 +41,9 @@ Public Module ModPVscout
                 ' written and no check runs, which keeps unchanged roofs from being re-checked.
                 ' Each system names its getters differently, so a get/set pair must come from the
                 ' same system.
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).getEingabeSchneelast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).getEingabeWindlast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).setEingabeSchneelast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).setEingabeWindlast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellsystem).Winddruck_kN_pro_m2 = default_values.Item2
                     ' While load is set, the new loads are stored but the layout is not
                     ' re-checked. Outside loading, a roof is re-checked only when one of its loads
                     ' actually changed.
@@ -54,9 +54,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix Then   'Prüft ob RallaTix ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -64,9 +64,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.Welvotia.Garleren Then           'Prüft ob Garleren ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).getEingabeSchneelast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).getEingabeWindlast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).setEingabeSchneelast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).setEingabeWindlast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Welvotia.Garleren).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -74,9 +74,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra Then   'Prüft ob Lanvotra ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -84,9 +84,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC Then   'Prüft ob IXRATEC ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).getEingabeSchneelast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).getEingabeWindlast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).setEingabeSchneelast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).setEingabeWindlast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -94,9 +94,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.welvinex.BasisGestellWelvinex Then   'Prüft ob welvinex ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).getEingabeSchneelast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).getEingabeWindlast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).setEingabeSchneelast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).setEingabeWindlast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.welvinex.BasisGestellWelvinex).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -104,9 +104,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio Then   'Prüft ob SelraRio ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.SelraRio.BasisGestellSelraRio).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -114,9 +114,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor Then   'Prüft ob Obrotor ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Obrotor.BasisGestellObrotor).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If
@@ -124,15 +124,15 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then   'Prüft ob Zenlalio ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).Winddruck_kN_pro_m2 = default_values.Item2
                     ' Zenlalio also takes technology, location and terrain category from the
                     ' project and drops its stored result. This only happens when a load differs,
                     ' so a change to these alone leaves the frame as it was.
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setTechnologie(g_projekt.getTechnologie())
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setStandort(g_projekt.getStandort())
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setGelaendekategorie(g_projekt.getGelaendekategorie())
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).GelaendeKategorie = g_projekt.getGelaendekategorie()
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setErgebnis(Nothing)
                     If Not load Then
                         dach.CheckAufstaenderung(False)
@@ -141,14 +141,14 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is PVscout.Gestellsystem.elmenia.BasisGestellelmenia Then   'Prüft ob elmenia ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).Winddruck_kN_pro_m2 = default_values.Item2
                     ' As with Zenlalio, the project settings are copied and the old result is
                     ' cleared only when snow or wind load differs.
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setTechnologie(g_projekt.getTechnologie())
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setStandort(g_projekt.getStandort())
-                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setGelaendekategorie(g_projekt.getGelaendekategorie())
+                    CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).GelaendeKategorie = g_projekt.getGelaendekategorie()
                     CType(dach.Aufstaenderung.Belegung.Gestell, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).setErgebnis(Nothing)
                     If Not load Then
                         dach.CheckAufstaenderung(False)
@@ -157,9 +157,9 @@ Public Module ModPVscout
             End If
 
             If TypeOf dach.Aufstaenderung.Belegung.Gestell Is Renvotro.Gestellsystem.Basis Then       'Prüft ob Renvotro ausgewählt
-                If CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).getSchneeLast_kN_pro_m2() <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).getWindLast_kN_pro_m2() <> default_values.Item2 Then
-                    CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).setSchneeLast_kN_pro_m2(default_values.Item1)
-                    CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).setWindLast_kN_pro_m2(default_values.Item2)
+                If CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).SchneelastAmBoden_kN_pro_m2 <> default_values.Item1 OrElse CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).Winddruck_kN_pro_m2 <> default_values.Item2 Then
+                    CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).SchneelastAmBoden_kN_pro_m2 = default_values.Item1
+                    CType(dach.Aufstaenderung.Belegung.Gestell, Renvotro.Gestellsystem.Basis).Winddruck_kN_pro_m2 = default_values.Item2
                     If Not load Then
                         dach.CheckAufstaenderung(False)
                     End If

@@ -755,6 +755,133 @@ Namespace PVscout.Dachzeichnung
 
 #End Region
 
+#Region "Aufständerung und Dachdaten der Generatormaske"
+
+        ''' <summary>
+        ''' Die Aufständerung des Dachs (ModPVscout.5): ihre Belegung trägt das gelegte Gestell; sie gibt
+        ''' die Ausrichtung an das Dach und den Sonneneinfallswinkel an das Gestellsystem des Dachs weiter.
+        ''' </summary>
+        Public ReadOnly Property Aufstaenderung As DatenAufstaenderung
+            Get
+                Return New DatenAufstaenderung(Me)
+            End Get
+        End Property
+
+        Public Function getAufstaenderung() As DatenAufstaenderung
+            Return Me.Aufstaenderung
+        End Function
+
+        ''' <summary>
+        ''' Nach geänderten Lasten oder geänderter Ausrichtung: die Statik des gelegten Gestells gilt nicht mehr
+        ''' und wird beim nächsten Gestellschritt neu gerechnet.
+        ''' </summary>
+        Public Sub CheckAufstaenderung(ByVal p_AusrichtungGeaendert As Boolean)
+            Me.StatikUngueltig_DurchAenderungNeigungOderAusrichtung = True
+        End Sub
+
+        Public Function Dachausrichtung_Grad() As Integer
+            Return Me.Ausrichtung_grad
+        End Function
+
+        ''' <summary>Richtet das (Flach-)Dach nach der Windrichtung aus.</summary>
+        Public Sub setWindrichtung_Grad(ByVal p_Grad As Double)
+            Me.Ausrichtung_grad = CInt(p_Grad)
+        End Sub
+
+        ''' <summary>Sparrenbreite aus der Generatormaske in cm.</summary>
+        Public Property Sparrenbreite As Integer
+            Get
+                Return CInt(Me.BreiteDachkonstruktion_cm)
+            End Get
+            Set(value As Integer)
+                Me.BreiteDachkonstruktion_cm = value
+            End Set
+        End Property
+
+        ''' <summary>Randabstände der Generatormaske: First oben, Traufe unten, Ortgang links und rechts.</summary>
+        Public Property RandabstandFirst As Decimal
+            Get
+                Return CDec(Me.RandabstandOben)
+            End Get
+            Set(value As Decimal)
+                Me.RandabstandOben = value
+            End Set
+        End Property
+
+        Public Property RandabstandTraufe As Decimal
+            Get
+                Return CDec(Me.RandabstandUnten)
+            End Get
+            Set(value As Decimal)
+                Me.RandabstandUnten = value
+            End Set
+        End Property
+
+        Public Property RandabstandOrtgangLinks As Double
+            Get
+                Return Me.RandabstandLinks
+            End Get
+            Set(value As Double)
+                Me.RandabstandLinks = value
+            End Set
+        End Property
+
+        Public Property RandabstandOrtgangRechts As Double
+            Get
+                Return Me.RandabstandRechts
+            End Get
+            Set(value As Double)
+                Me.RandabstandRechts = value
+            End Set
+        End Property
+
+        Public Property Lastzone As Decimal
+        Public Property Modultyp As String
+        Public Property IstFreiflaeche As Boolean
+        Public Property IstDachdachflaeche As Boolean
+
+        ''' <summary>Die Aufständerung eines Dachs, wie ModPVscout.5 sie anspricht.</summary>
+        Public Class DatenAufstaenderung
+
+            Private ReadOnly m_Dach As DatenDachzeichnung
+
+            Friend Sub New(ByVal p_Dach As DatenDachzeichnung)
+                m_Dach = p_Dach
+            End Sub
+
+            ''' <summary>Die Belegung der Aufständerung: die Module des Dachs auf ihrem Gestell.</summary>
+            Public ReadOnly Property Belegung As DatenAufstaenderung
+                Get
+                    Return Me
+                End Get
+            End Property
+
+            Public Function getBelegung() As DatenAufstaenderung
+                Return Me
+            End Function
+
+            ''' <summary>Das gelegte Gestell (das Gestellsystem des Dachs).</summary>
+            Public ReadOnly Property Gestell As Galnelio.[Interface].Gestellsystem.IGestellsystem
+                Get
+                    Return m_Dach.Gestellsystem
+                End Get
+            End Property
+
+            Public Sub setDachausrichtung_Grad(ByVal p_Grad As Integer)
+                m_Dach.Ausrichtung_grad = p_Grad
+            End Sub
+
+            ''' <summary>Gibt den Sonneneinfallswinkel des Dachs an sein Gestellsystem weiter.</summary>
+            Public Sub SetSonnenEinfallsWinkel()
+                If m_Dach.BaseGestellsystem IsNot Nothing Then
+                    m_Dach.BaseGestellsystem.SonnenEinfallwinkel_grad = m_Dach.SonnenEinfallwinkel_grad
+                End If
+            End Sub
+
+        End Class
+
+#End Region
+
     End Class
 
 End Namespace
