@@ -145,7 +145,7 @@ Partial Public Module ModPVscout
         End If
 
         ' The geometry is built from the defaulted dimensions and needs Dachart to be set first.
-        neueDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, False, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
+        neueDachzeichnung.erzeugeDachEckpunkte(neueDachzeichnung.Dachart, False, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
 
         'AZIMUT
         Try
@@ -190,7 +190,7 @@ Partial Public Module ModPVscout
         ' The identifier is carried over only for the active drawing. Otherwise the new drawing
         ' keeps its own.
         If g_projekt.Dachverwaltung.IstAktiv(AktuelleDachzeichnung) Then
-            neueDachzeichnung.Kennung = AktuelleDachzeichnung.Kennung
+            neueDachzeichnung.ID = AktuelleDachzeichnung.ID
         End If
 
         'EINDECKUNG
@@ -227,7 +227,7 @@ Partial Public Module ModPVscout
         neueDachzeichnung.StartPosition = DirectCast(generatordaten.cboStartPosition.SelectedValue, Galnelio.Dachzeichnung.Typ.StartPosition)
 
         neueDachzeichnung.Bezeichnung = AktuelleDachzeichnung.Bezeichnung
-        ' This changes the current drawing before the IstGleich comparison, whichever branch
+        ' This changes the current drawing before the Equals comparison, whichever branch
         ' follows.
         AktuelleDachzeichnung.Dacheindeckung = neueDachzeichnung.Dacheindeckung
         ' The default mounting system depends on the new drawing. Roof type, construction and
@@ -250,7 +250,7 @@ Partial Public Module ModPVscout
         ' Dachzeichnung übernehmen
         If AktuelleDachzeichnung.ListePVModule.Count > 0 OrElse AktuelleDachzeichnung.ListeDachobjekte.Count > 0 Then
 
-            If Not AktuelleDachzeichnung.IstGleich(neueDachzeichnung) Then
+            If Not AktuelleDachzeichnung.Equals(neueDachzeichnung) Then
 
                 If AktuelleDachzeichnung Is Nothing Then
                     g_projekt.Dachverwaltung.Uebernehmen(neueDachzeichnung)
@@ -318,7 +318,7 @@ Partial Public Module ModPVscout
                             AktuelleDachzeichnung.DachAbmessung_d_mm = abmessung4
                             AktuelleDachzeichnung.DachAbmessung_e_mm = abmessung5
                             AktuelleDachzeichnung.ModuleDachkantenparallel = neueDachzeichnung.ModuleDachkantenparallel
-                            AktuelleDachzeichnung.ErzeugeDachgeometrie(neueDachzeichnung.Dachart, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
+                            AktuelleDachzeichnung.erzeugeDachEckpunkte(neueDachzeichnung.Dachart, False, neueDachzeichnung.DachAbmessung_a_mm, neueDachzeichnung.DachAbmessung_b_mm, neueDachzeichnung.DachAbmessung_c_mm, neueDachzeichnung.DachAbmessung_d_mm, neueDachzeichnung.DachAbmessung_e_mm)
                             If AktuelleDachzeichnung.ListeDachkonstruktion IsNot Nothing Then
                                 AktuelleDachzeichnung.ListeDachkonstruktion = New List(Of Galnelio.Dachzeichnung.Data.Dachkonstruktion)
                             End If

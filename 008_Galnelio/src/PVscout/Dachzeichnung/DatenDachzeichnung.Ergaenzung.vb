@@ -772,11 +772,15 @@ Namespace PVscout.Dachzeichnung
         End Function
 
         ''' <summary>
-        ''' Nach geänderten Lasten oder geänderter Ausrichtung: die Statik des gelegten Gestells gilt nicht mehr
-        ''' und wird beim nächsten Gestellschritt neu gerechnet.
+        ''' Nach geänderten Lasten (False) oder geänderter Ausrichtung (True): die Statik des gelegten Gestells
+        ''' gilt nicht mehr und wird beim nächsten Gestellschritt neu gerechnet.
         ''' </summary>
         Public Sub CheckAufstaenderung(ByVal p_AusrichtungGeaendert As Boolean)
-            Me.StatikUngueltig_DurchAenderungNeigungOderAusrichtung = True
+            If p_AusrichtungGeaendert Then
+                Me.StatikUngueltig_DurchAenderungNeigungOderAusrichtung = True
+            Else
+                Me.StatikUngueltig_WegenStandortAenderung = True
+            End If
         End Sub
 
         Public Function Dachausrichtung_Grad() As Integer
@@ -839,6 +843,8 @@ Namespace PVscout.Dachzeichnung
         Public Property Modultyp As String
         Public Property IstFreiflaeche As Boolean
         Public Property IstDachdachflaeche As Boolean
+        ''' <summary>Der Modulzwischenraum aus der Generatormaske (Eingabe durch 10).</summary>
+        Public Property Modulzwischenraum As Decimal
 
         ''' <summary>Die Aufständerung eines Dachs, wie ModPVscout.5 sie anspricht.</summary>
         Public Class DatenAufstaenderung
