@@ -6,6 +6,9 @@ Namespace Galnelio.Typ
     Public Class Dachkonstruktion
         Inherits Base
 
+        ''' <summary>Name des XML-Elements, unter dem die Gestellsysteme die Dachkonstruktion schreiben.</summary>
+        Public Const Gruppe As String = "Dachkonstruktion"
+
         Public Shared UNBEKANNT As Dachkonstruktion
         Public Shared SPARRENDACH As Dachkonstruktion
         Public Shared PFETTENDACH As Dachkonstruktion

@@ -8,6 +8,9 @@ Namespace MiveTro.Typ
     Partial Public Class Klemmsystem
         Implements System.Xml.Serialization.IXmlSerializable
 
+        ''' <summary>Name des XML-Elements, unter dem die Gestellsysteme das Klemmsystem schreiben.</summary>
+        Public Const Gruppe As String = "Klemmsystem"
+
 #Region "öffentliche Eigenschaften"
 
         ''' <summary>

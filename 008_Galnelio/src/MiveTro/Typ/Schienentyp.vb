@@ -14,6 +14,9 @@ Namespace MiveTro.Typ
 	Partial Public Class Schienentyp
 		Inherits Galnelio.BasisKlasse
 
+		''' <summary>Name des XML-Elements, unter dem die Gestellsysteme den Schienentyp schreiben.</summary>
+		Public Const Gruppe As String = "Schienentyp"
+
 		Protected Const c_XML_ELEMENT_STATIKWERTETABELLE As String = "StatikWerteTabelle"
 		Protected Const c_XML_ELEMENT_LISTE_ARTEN As String = "Arten"
 		Protected Const c_XML_ELEMENT_ART As String = "Art"

@@ -275,7 +275,7 @@ Partial Public Class EinlagigesKlemmsystem
         Mittelklemme = BedarfsListe.AnzahlMittelklemmen_St
         If Endklemme > 0 Then
             '--- Klemmen
-            Dim StkListKlemme = getEndKlemme(Me.Modul)
+            Dim StkListKlemme As Galnelio.Artikel.Artikel = getEndKlemme(Me.Modul)
             If StkListKlemme IsNot Nothing Then
                 StkList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, Endklemme, 1, StkListKlemme, Dachzeichnung.ID))
             End If
@@ -297,7 +297,7 @@ Partial Public Class EinlagigesKlemmsystem
         End If
         If Mittelklemme > 0 Then
             '--- Klemmen
-            Dim StkListKlemme = getMittelKlemme(Me.Modul)
+            Dim StkListKlemme As Galnelio.Artikel.Artikel = getMittelKlemme(Me.Modul)
             If StkListKlemme IsNot Nothing Then
                 StkList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, Mittelklemme, 1, StkListKlemme, Dachzeichnung.ID))
             End If
