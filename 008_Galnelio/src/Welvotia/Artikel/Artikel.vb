@@ -107,6 +107,24 @@ Namespace Welvotia.Artikel
             MyClass.New()
             p_artikel.CopyTo(Me, False)
         End Sub
+
+        ''' <summary>
+        ''' Neuer Artikel aus der Garleren-Artikeltabelle (ModDatenbankGarleRen): Artikelnummer, Bezeichnung
+        ''' (erste Beschreibung), Format (zweite Beschreibung), Einheit, Hersteller, Lieferant, Einbauanleitung.
+        ''' </summary>
+        Public Sub New(ByVal p_ArtNr As String, ByVal p_Bezeichnung As ArtikelText, ByVal p_Format As ArtikelText, ByVal p_Einheit As Unit, ByVal p_Hersteller As String, ByVal p_Lieferant As String, ByVal p_Einbauanleitung As String)
+            MyClass.New()
+            Me.Artikelnummer = p_ArtNr
+            Me.Beschreibung1 = p_Bezeichnung
+            Me.Beschreibung2 = p_Format
+            Me.Einheit = p_Einheit
+            Me.Hersteller = p_Hersteller
+            Me.Lieferant = p_Lieferant
+            Me.Einbauanleitung = p_Einbauanleitung
+        End Sub
+
+        Public Property Lieferant As String = String.Empty
+        Public Property Einbauanleitung As String = String.Empty
 #End Region
 
 #Region "Methods"

@@ -159,6 +159,14 @@ Namespace Welvotia.Artikel
             p_BlecheVerblechung.CopyTo(Me, False)
         End Sub
 
+        ''' <summary>Neues Blech aus der Garleren-Artikeltabelle, mit Oberfläche, Art der Verblechung und Blechtyp (Nummer).</summary>
+        Public Sub New(ByVal p_ArtNr As String, ByVal p_Bezeichnung As Galnelio.Datentypen.ArtikelText, ByVal p_Format As Galnelio.Datentypen.ArtikelText, ByVal p_Einheit As Unit, ByVal p_Hersteller As String, ByVal p_Lieferant As String, ByVal p_Einbauanleitung As String, ByVal p_Oberflaeche As Typ.GarlerenOberflaeche, ByVal p_ArtDerVerblechung As ArtDerVerblechung, ByVal p_Nummer As Integer)
+            MyBase.New(p_ArtNr, p_Bezeichnung, p_Format, p_Einheit, p_Hersteller, p_Lieferant, p_Einbauanleitung)
+            Me.Oberflaeche = p_Oberflaeche
+            Me.ArtDerVerblechung = p_ArtDerVerblechung
+            Me.BlechTyp = p_Nummer
+        End Sub
+
         Public Function Copy() As BlecheVerblechung
             Return New BlecheVerblechung(Me)
         End Function

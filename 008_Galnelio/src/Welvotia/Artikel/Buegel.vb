@@ -91,6 +91,13 @@ Partial Public Class Buegel
         p_Buegel.CopyTo(Me, False)
     End Sub
 
+    ''' <summary>Neuer Bügel aus der Garleren-Artikeltabelle, mit Oberfläche und Bauform.</summary>
+    Public Sub New(ByVal p_ArtNr As String, ByVal p_Bezeichnung As Galnelio.Datentypen.ArtikelText, ByVal p_Format As Galnelio.Datentypen.ArtikelText, ByVal p_Einheit As Galnelio.Typ.Unit, ByVal p_Hersteller As String, ByVal p_Lieferant As String, ByVal p_Einbauanleitung As String, ByVal p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche, ByVal p_Variante As Galnelio.Dachzeichnung.BuegelVariante)
+        MyBase.New(p_ArtNr, p_Bezeichnung, p_Format, p_Einheit, p_Hersteller, p_Lieferant, p_Einbauanleitung)
+        Me.Oberflaeche = p_Oberflaeche
+        Me.BuegelVariante = p_Variante
+    End Sub
+
     Public Shadows Function Copy() As Buegel
         Return New Buegel(Me)
     End Function

@@ -156,6 +156,14 @@ Partial Public Class Profil
         p_Profil.CopyTo(Me, False)
     End Sub
 
+    ''' <summary>Neues Profil aus der Garleren-Artikeltabelle, mit Oberfläche, Lage und Typnummer (der Länge aus der Tabelle).</summary>
+    Public Sub New(ByVal p_ArtNr As String, ByVal p_Bezeichnung As Galnelio.Datentypen.ArtikelText, ByVal p_Format As Galnelio.Datentypen.ArtikelText, ByVal p_Einheit As Galnelio.Typ.Unit, ByVal p_Hersteller As String, ByVal p_Lieferant As String, ByVal p_Einbauanleitung As String, ByVal p_Oberflaeche As Welvotia.Typ.GarlerenOberflaeche, ByVal p_Position As Galnelio.Typ.Richtung, ByVal p_ProfilTyp As Integer)
+        MyBase.New(p_ArtNr, p_Bezeichnung, p_Format, p_Einheit, p_Hersteller, p_Lieferant, p_Einbauanleitung)
+        Me.Oberflaeche = p_Oberflaeche
+        Me.Position = p_Position
+        Me.ProfilTyp = p_ProfilTyp
+    End Sub
+
     Public Function Copy() As Profil
         Return New Profil(Me)
     End Function
