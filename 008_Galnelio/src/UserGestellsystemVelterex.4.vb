@@ -121,7 +121,7 @@ Partial Public Class UserGestellsystemVelterex
 
         ' Trapezoidal sheet roofs draw their hooks from the trapezoid query, and all other
         ' coverings from the general one.
-        If ModPVscout.getAktuellesDach().istTrapezblech Then
+        If ModPVscout.getAktuellesDach().istTrapez Then
             For Each haki As Galnelio.Artikel.Haken In ModDatenbankVelterex.getDatabaseHakenVelterexTrapez(material, False)
                 Me.comboBefestigungsmittel.Items.Add(haki)
             Next

@@ -15,6 +15,16 @@ Namespace Galnelio.Statik
         Public Sub New()
         End Sub
 
+        ''' <summary>Ein Modul für die Lastberechnung mit Gewicht und Abmessungen (DatenDachzeichnung.getModul).</summary>
+        Public Sub New(ByVal p_Gewicht_Kg As Decimal, ByVal p_Breite_mm As Decimal, ByVal p_Laenge_mm As Decimal)
+            Me.Gewicht_Kg = p_Gewicht_Kg
+            Me.Breite_mm = p_Breite_mm
+            Me.Laenge_mm = p_Laenge_mm
+        End Sub
+
+        ''' <summary>Die Dicke (Rahmenhöhe) des Moduls in mm.</summary>
+        Public Property Dicke_mm As Decimal
+
         Public Property Laenge_mm As Decimal Implements Galnelio.Interface.Statik.IPVModul.Laenge_mm
         Public Property Breite_mm As Decimal Implements Galnelio.Interface.Statik.IPVModul.Breite_mm
         Public Property Gewicht_Kg As Decimal Implements Galnelio.Interface.Statik.IPVModul.Gewicht_Kg

@@ -265,9 +265,9 @@ Namespace PVscout.Dachzeichnung
         End Function
 
         Public Function getStatikPvModul(ByVal p_Hochkant As Boolean) As Galnelio.Statik.PVModul
-            ' The static model gets the module type, the current module count and the
+            ' The static model gets the module type, the roof pitch and the
             ' portrait/landscape orientation.
-            Return New Galnelio.Statik.PVModul(Me.getPVModul(), Me.getPVModulAnzahl(), p_Hochkant)
+            Return getModul(Me.getPVModul(), Me.DachNeigung_grad, p_Hochkant)
         End Function
     End Class
 

@@ -24,8 +24,8 @@ Namespace PVscout.Dachzeichnung
 
             PVModulGewicht_kg = p_PvModul.Gewicht
             PVModulBreite_cm = p_PvModul.Breite
-            PVModulDicke_cm = p_PvModul.Dicke
-            PVModulHoehe_cm = p_PvModul.Hoehe
+            PVModulDicke_cm = p_PvModul.Dicke_mm
+            PVModulHoehe_cm = p_PvModul.Laenge_mm
 
             ' The tilt in degrees is passed on unchanged, with no conversion.
             Dim neigung As Double = p_Neigung_Grad
@@ -37,11 +37,11 @@ Namespace PVscout.Dachzeichnung
             ' swapping the sizes: a module 100 cm wide and 170 cm high passes 100 then 170 even
             ' when Hochkant is set.
             LastPVModul = New Galnelio.Statik.PVModul(PVModulGewicht_kg, PVModulBreite_cm, PVModulHoehe_cm)
-            LastPVModul.Hochkant = hochkant
-            LastPVModul.Gewicht = PVModulGewicht_kg
-            LastPVModul.Neigung = neigung
+            LastPVModul.istHochkantMontage = hochkant
+            LastPVModul.Gewicht_Kg = PVModulGewicht_kg
+            LastPVModul.Neigung_Grad = neigung
             ' Thickness is not a constructor argument, so it must be set here, after construction.
-            LastPVModul.Dicke = PVModulDicke_cm
+            LastPVModul.Dicke_mm = PVModulDicke_cm
 
             Return LastPVModul
         End Function
