@@ -174,6 +174,13 @@ Partial Public Class UserGestellsystemAuslastung
 
 #End Region
 
+    ''' <summary>Der in comboGestellsystemTyp gewählte elmenia-Gestellsystemtyp (Nothing ohne Auswahl).</summary>
+    Private ReadOnly Property gestellsystemTyp As PVscout.Gestellsystem.Gestellsystemtyp
+        Get
+            Return TryCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp)
+        End Get
+    End Property
+
 
 End Class
 End Namespace

@@ -30,7 +30,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim schnee_und_windlast As Tuple(Of Decimal, Decimal)
 
-        Dim modul As PVModul
+        Dim modul As Galnelio.Artikel.PVModul
 
         Dim windzoneModule As Decimal
 
@@ -173,7 +173,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim schnee_und_windlast As Tuple(Of Decimal, Decimal)
 
-        Dim modul As PVModul
+        Dim modul As Galnelio.Artikel.PVModul
 
         Dim windzoneModule As Decimal
 
@@ -315,7 +315,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim schneelast_kN_pro_m2 As Decimal = schnee_und_windlast.Item1
 
-        Dim modul As PVModul = CType(Me.Parent, FrmGestellsystem).PVModul
+        Dim modul As Galnelio.Artikel.PVModul = CType(Me.Parent, FrmGestellsystem).PVModul
 
         Dim windzoneModule As Decimal = dachZeichnung.WindzoneModule
 
@@ -330,13 +330,13 @@ Partial Public Class UserGestellsystemAuslastung
 
         If anzahlBfm = 1 Then
 
-            If dachZeichnung.Dachkonstruktion = Dachkonstruktion.PFETTENDACH Then
+            If dachZeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
 
                 standardDach = False
 
             End If
 
-        ElseIf dachZeichnung.Dachkonstruktion = Dachkonstruktion.SPARRENDACH Then
+        ElseIf dachZeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
 
             standardDach = False
 
