@@ -51,5 +51,24 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
         End If
     End Sub
 
+    ''' <summary>
+    ''' Gibt ein Eingabefeld frei (Standardfarbe) oder sperrt es (Sperrfarbe).
+    ''' </summary>
+    Private Sub setControlEditableBackcolored(ByVal p_Control As Galnelio.Controls.TextBoxDescValueUnitLanguage, Optional ByVal p_Editierbar As Boolean = True)
+        p_Control.Enabled = p_Editierbar
+        If p_Editierbar Then
+            p_Control.txtValue.setMyBaseBackColor(Style.Color.Textbox.getTextBoxDefaultBackColor)
+        Else
+            p_Control.txtValue.setMyBaseBackColor(Style.Color.Textbox.getTextBoxBackColorDisabled)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Färbt ein Pflichtfeld ohne gültigen Wert in der Fehlerfarbe, wie FrmGestellsystem.checkForWelvotia.
+    ''' </summary>
+    Private Sub setControlMandantoryBackcolored(ByVal p_Control As Galnelio.Controls.TextBoxDescValueUnitLanguage)
+        p_Control.txtValue.setMyBaseBackColor(Style.Color.Textbox.getTextBoxErrorBackColor)
+    End Sub
+
 
 End Class
