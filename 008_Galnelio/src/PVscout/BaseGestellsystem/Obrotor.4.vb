@@ -136,13 +136,13 @@ Namespace PVscout.BaseGestellsystem
         Public Function istGestellTrapezQF() As Boolean
             ' Landscape (QF) means trapezoid type and not portrait. istGestellTrapezHF covers the
             ' portrait case.
-            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Not Me.istHochformat() Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Not Me.istTrapezHF Then
                 Return True
             End If
             Return False
         End Function
         Public Function istGestellTrapezHF() As Boolean
-            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Me.istHochformat() Then
+            If Me.GsysArt = Global.Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ AndAlso Me.istTrapezHF Then
                 Return True
             End If
             Return False
@@ -227,7 +227,7 @@ Namespace PVscout.BaseGestellsystem
             ' Rounded to 5 decimals, i.e. 0.01 mm. Example: a 1.65 m module at 15° has an
             ' effective height of 1.65 × sin 15° ≈ 0.42705 m. Multiplied by tan 15° ≈ 0.26795,
             ' that gives 0.11443 m.
-            Return Math.Round(Me.ModulAbmessungEffektiv_m(p_hochkant).Height * Math.Tan(Me.Neigung_Grad * grad_arm), 5)
+            Return Math.Round(Me.ModulAbmessungEffektiv_m(p_hochkant).Height * Math.Tan(Me.Aufstaenderungswinkel_Grad * grad_arm), 5)
         End Function
 
 
@@ -264,7 +264,7 @@ Namespace PVscout.BaseGestellsystem
             Get
                 ' Width is the module's full width across the rows. Height is the module height
                 ' projected by the tilt. Example: 1.65 m at 20° gives 1.65 × sin 20° ≈ 0.5643 m.
-                Return New SizeF(Me.getModulBreite_m(p_Hochkant), Me.getModulHoehe_m(p_Hochkant) * Math.Sin(Me.Neigung_Grad * Math.PI / 180))
+                Return New SizeF(Me.getModulBreite_m(p_Hochkant), Me.getModulHoehe_m(p_Hochkant) * Math.Sin(Me.Aufstaenderungswinkel_Grad * Math.PI / 180))
             End Get
         End Property
 
