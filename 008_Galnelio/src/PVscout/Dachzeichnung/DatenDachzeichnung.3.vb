@@ -183,7 +183,7 @@ Namespace PVscout.Dachzeichnung
             Me.Azimut_grad = 0
             Me.DrehungDerZeichnungUmGrad = 180
             Me.DachLaenge_mm = 15000
-            Me.DachBreite_mm = 15000
+            Me.DachAbmessung_b_mm = 15000
             Me.SetManuellePufferZwischenUNDHoeheInMMAndArtDesDaches(Galnelio.Typ.Dachart.FLACHDACH, False, Me.ManuellePufferZwischenUndHoeheHorizontaleAusr, Me.ManuellePufferZwischenUndHoeheVertikaleAusr, 0, 0, 0)
             Me.Rasterweite_mm = 5000
             ' This goes through the overridden setter, which may replace the mounting system with
