@@ -35,6 +35,10 @@ Partial Public Class Schienentyp
     Public Const c_Typ_C_Stick As String = "C Stick"
     Public Const c_Typ_BS As String = "BS"
     Public Const c_Typ_ReLight As String = "ReLight"
+    ''' <summary>Schlüssel (Bezeichnungen) der Schienentypen der ReLight-Ost-West-Aufständerung, wie ReLightOstWestAufstaenderung sie in der Schienentyp-Datenbank sucht.</summary>
+    Public Const Get_PVRacks As String = "Get_PVRacks"
+    Public Const Get_PVRacks_Q As String = "Get_PVRacks_Q"
+    Public Const PVRacks_Ost_West_Klemme As String = "PVRacks_Ost_West_Klemme"
 
     Private m_StatikWerteTabelle As Galnelio.Statik.StatikWerteTabelle
     Public Property StatikWerteTabelle() As Galnelio.Statik.StatikWerteTabelle
