@@ -3,6 +3,16 @@ Imports PVscout.Gestellsystem.Calnovia
 Partial Public Class FrmFixZParameter
 #Region "Methoden..."
     ''' <summary>
+    ''' Das Fenster mit den FixZ-Werten, vom Fenster p_Owner gehalten (FrmBase) und mit den Werten aus
+    ''' p_FixZParameter gefüllt.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As System.Windows.Forms.Form, ByVal p_FixZParameter As FixZParameter)
+        MyBase.New(p_Owner, String.Empty)
+        Me.InitializeComponent()
+        Me.setzeParameter(p_FixZParameter)
+    End Sub
+
+    ''' <summary>
     ''' Fills the fields and drawing captions; captions round to one decimal in the current culture,
     ''' e.g. 12.34 shows as "12.3 mm".
     ''' </summary>
