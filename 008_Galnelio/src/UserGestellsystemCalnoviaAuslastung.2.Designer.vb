@@ -455,7 +455,7 @@ Partial Class UserGestellsystemCalnoviaAuslastung
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.UserGestellsystemkonfigurationFixZ1.Dachneigung = 0.0R
         Me.UserGestellsystemkonfigurationFixZ1.FixZParameter = Nothing
-        Me.UserGestellsystemkonfigurationFixZ1.FixZSystem = PVscout.Gestellsystem.Calnovia.FixZParameter.System.FixZ7
+        Me.UserGestellsystemkonfigurationFixZ1.GewaehltesSystem = PVscout.Gestellsystem.Calnovia.FixZParameter.System.FixZ7
         Me.UserGestellsystemkonfigurationFixZ1.Location = New System.Drawing.Point(365, 0)
         Me.UserGestellsystemkonfigurationFixZ1.Modulbreite = 0.0R
         Me.UserGestellsystemkonfigurationFixZ1.Name = "UserGestellsystemkonfigurationFixZ1"

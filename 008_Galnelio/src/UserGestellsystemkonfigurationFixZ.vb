@@ -27,6 +27,9 @@ Public Class UserGestellsystemkonfigurationFixZ
     Public Property Dachneigung As Double
     Public Property Sonneneinfallswinkel As Double
     Public Property GewaehltesSystem As PVscout.Gestellsystem.Calnovia.FixZParameter.System
+    ''' <summary>Modulbreite und Sparrenabstand, wie der Designer der Auslastungsmaske sie setzt.</summary>
+    Public Property Modulbreite As Double
+    Public Property Sparrenabstand As Double
 
     'Parameter FixZ
     Public ReadOnly Property DialogFixZInfos As FrmFixZParameter
