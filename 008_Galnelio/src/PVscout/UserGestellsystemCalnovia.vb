@@ -188,7 +188,7 @@ Partial Public Class UserGestellsystemCalnovia
                     ' Item2 is used as the wind load and Item1 as the load on top.
                     Dim windlast_in_kN_pro_m2 As Decimal = windlastliste.Item2
                     Dim auflast_in_kN_pro_m2 As Decimal = windlastliste.Item1
-                    Dim schneeLast_in_kN_pro_m2 As Double = zeichnung.Schneelast_kN_pro_m2
+                    Dim schneeLast_in_kN_pro_m2 As Double = zeichnung.Schneelast
                     Dim deltaQ As Double = CDbl(zeichnung.DatenGestellsystem.WindlastAuf)
                     Dim hakenabstand_in_m As Double = CDbl(zeichnung.Hakenabstand_m)
 
