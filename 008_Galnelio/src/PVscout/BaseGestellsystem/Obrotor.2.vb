@@ -16,7 +16,7 @@ Partial Public Class Obrotor
 
 
             Dim typ As Type
-            Dim modul As Artikel.PVModul
+            Dim modul As Galnelio.Artikel.PVModul
             Dim ModulTypElement As String
             Dim Xelement As String
             Dim YElement As String
