@@ -268,4 +268,39 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>
+    ''' Der Verbrauch des Projekts, wie die Speicherauswahl ihn liest: SpeicherDaten.Eigenverbrauchsanteil
+    ''' ist der Eigenverbrauchswert des Lastprofils in Prozent (Lastprofil_EigenverbrauchWert).
+    ''' </summary>
+    Public Class VerbrauchDaten
+
+        Private ReadOnly m_Projekt As Projekt
+
+        Public Sub New(ByVal p_Projekt As Projekt)
+            m_Projekt = p_Projekt
+        End Sub
+
+        Public ReadOnly Property SpeicherDaten As VerbrauchDaten
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Property Eigenverbrauchsanteil As Decimal
+            Get
+                Return m_Projekt.Lastprofil_EigenverbrauchWert
+            End Get
+            Set(value As Decimal)
+                m_Projekt.Lastprofil_EigenverbrauchWert = value
+            End Set
+        End Property
+
+    End Class
+
+    Public ReadOnly Property Verbrauch() As VerbrauchDaten
+        Get
+            Return New VerbrauchDaten(Me)
+        End Get
+    End Property
+
 End Class
