@@ -801,10 +801,6 @@ Partial Public Class Projekt
         End Get
     End Property
 
-    Public Function getDcAnlagengroesse() As Double
-        Return Anlagengroesse_kWp
-    End Function
-
     Public Function getAnzahlModule() As Integer
         Return AnzahlModule
     End Function
@@ -1173,6 +1169,17 @@ Partial Public Class Projekt
     Public ReadOnly Property Gebaeude() As PVscout.Dachzeichnung.DatenDachzeichnung
         Get
             Return ModPVscout.getAktuellesDach()
+        End Get
+    End Property
+
+#End Region
+
+#Region "Dachzeichnungen"
+
+    ''' <summary>Die Dachzeichnungen des Projekts (die Dächer), wie die Strangverschaltung sie durchläuft.</summary>
+    Public ReadOnly Property Dachzeichnung() As DaecherListe
+        Get
+            Return m_Daecher
         End Get
     End Property
 
