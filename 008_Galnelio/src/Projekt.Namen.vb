@@ -1185,4 +1185,13 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Netzanschluss"
+
+    ''' <summary>Der Anschlusspunkt, an dem die Verschaltung ins Netz einspeist: der AC-Anschlussplan (Nothing ohne).</summary>
+    Public Function getNearestAnschlusspunktOfVerschaltung() As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Return m_ACAnschlussplan
+    End Function
+
+#End Region
+
 End Class

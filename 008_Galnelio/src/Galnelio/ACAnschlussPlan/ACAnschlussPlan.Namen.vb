@@ -157,6 +157,19 @@ Partial Public Class ACAnschlussPlan
     ''' <summary>Die Anlage ist auf Netzrückspeisung ausgelegt (ab 30 kVA gesetzt).</summary>
     Public Property NetzurückspeisungAusgelegt As Boolean
 
+    ''' <summary>Die Leistung je Phase in W (getLeistungVonPhaseEins/Zwei/Drei_W), wie die AC-Plan-Maske sie summiert.</summary>
+    Public Function getLeistungPhase1() As Decimal
+        Return getLeistungVonPhaseEins_W()
+    End Function
+
+    Public Function getLeistungPhase2() As Decimal
+        Return getLeistungVonPhaseZwei_W()
+    End Function
+
+    Public Function getLeistungPhase3() As Decimal
+        Return getLeistungVonPhaseDrei_W()
+    End Function
+
 End Class
 
 End Namespace
