@@ -21,6 +21,13 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
+        ''' <summary>Die Kennzahl der Geländekategorie (getValue), wie die Gestellsystem-Masken sie lesen.</summary>
+        Public ReadOnly Property Kategorie As Integer
+            Get
+                Return getValue()
+            End Get
+        End Property
+
     End Class
 
 End Namespace
