@@ -285,6 +285,16 @@ Partial Public Module ModPVscout
         Return False
     End Function
 
+    ''' <summary>Die Vollversion (nur mit gültiger Lizenz, Galnelio.Lizenz.LizenzInfo.istVollversion).</summary>
+    Public Function IstVollversion() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    ''' <summary>Die Dachzeichnung ist Teil der Vollversion.</summary>
+    Public Function istDachzeichnungLizenziert() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
     Private Sub CADExportStart(ByVal sender As Object, ByVal e As Object)
         starteCADExport()
     End Sub
