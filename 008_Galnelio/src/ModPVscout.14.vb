@@ -290,6 +290,24 @@ Partial Public Module ModPVscout
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()
     End Function
 
+    ''' <summary>Der Ordner der Artikeldatenbanken (getPfadDatabaseInklDirectorySeparatorChar), in den das Update die Artikel schreibt.</summary>
+    Public Function GetArtikelDataPath() As String
+        Return ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+    End Function
+
+    ''' <summary>Die Einheiten von Spannung, Strom und Leistung in den Spaltenköpfen der Verschaltung (V, A, W).</summary>
+    Public Function getEinheitSpannung() As String
+        Return "V"
+    End Function
+
+    Public Function getEinheitStrom() As String
+        Return "A"
+    End Function
+
+    Public Function getEinheitLeistung() As String
+        Return "W"
+    End Function
+
     ''' <summary>Die Dachzeichnung ist Teil der Vollversion.</summary>
     Public Function istDachzeichnungLizenziert() As Boolean
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()
