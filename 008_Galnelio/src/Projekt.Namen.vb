@@ -1194,4 +1194,22 @@ Partial Public Class Projekt
 
 #End Region
 
+#Region "Lastgänge"
+
+    ''' <summary>
+    ''' Die Lastgänge, die das Projekt schon hält (der importierte und der des Lastprofils);
+    ''' Nothing, wenn es keinen hält.
+    ''' </summary>
+    Public ReadOnly Property Lastgaenge() As List(Of Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+        Get
+            Dim liste As New List(Of Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+            If m_LastprofilImported IsNot Nothing Then liste.Add(m_LastprofilImported)
+            If getAktuellenLastgang() IsNot Nothing Then liste.Add(getAktuellenLastgang())
+            If liste.Count = 0 Then Return Nothing
+            Return liste
+        End Get
+    End Property
+
+#End Region
+
 End Class
