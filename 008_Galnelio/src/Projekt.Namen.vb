@@ -759,6 +759,12 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    Public ReadOnly Property UmrisseDachflaechen() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+    End Property
+
     ''' <summary>Der Name der gewählten Lastgangart (Lastgangtyp).</summary>
     Public Property LastgangName() As String
         Get
