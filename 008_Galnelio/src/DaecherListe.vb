@@ -201,6 +201,16 @@ Public Class DaecherListe
         End If
     End Sub
 
+    ''' <summary>Ob das Dach eines der Dächer des Projekts ist (in der Liste).</summary>
+    Public Function IstAktiv(ByVal p_Dach As Dachzeichnung.Data.Dachzeichnung) As Boolean
+        Return p_Dach IsNot Nothing AndAlso Contains(p_Dach)
+    End Function
+
+    ''' <summary>Übernimmt das Dach ins Projekt, wie aktualisiereDach.</summary>
+    Public Sub Uebernehmen(ByVal p_Dach As Dachzeichnung.Data.Dachzeichnung)
+        aktualisiereDach(p_Dach)
+    End Sub
+
     ''' <summary>Speichert die Daten eines Dachs in der Liste, wie aktualisiereDach.</summary>
     Public Sub Speichern(ByVal p_Dach As Object)
         aktualisiereDach(TryCast(p_Dach, Dachzeichnung.Data.Dachzeichnung))

@@ -759,6 +759,13 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Verwaltung der Dächer (IstAktiv, Uebernehmen): die Dachliste des Projekts.</summary>
+    Public ReadOnly Property Dachverwaltung() As DaecherListe
+        Get
+            Return m_Daecher
+        End Get
+    End Property
+
     Public ReadOnly Property UmrisseDachflaechen() As DaecherListe
         Get
             Return m_Daecher
