@@ -160,7 +160,7 @@ Partial Public Class FrmMain
                 If m_MenueLastEntryItemsMain IsNot Nothing Then
                     Me.MenuStripMain.Items.Add(m_MenueLastEntryItemsMain)
                 End If
-            Catch ex As Exception
+            Catch ex As System.Exception
                 ' A file name that is not a valid culture name makes the CultureInfo constructor
                 ' throw. That file gets no menu entry, and the loop goes on with the next file.
                 Console.WriteLine(m_Culture)
