@@ -112,7 +112,7 @@ Partial Public Class UserVerbrauch
 
     Public Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
 
-        Return Message.DESCVERBRAUCH
+        Return Galnelio.Controls.StatusMonitor.Message.DESCVERBRAUCH
 
     End Function
 
