@@ -1156,6 +1156,14 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Wechselrichter des AC-Anschlussplans (Nothing ohne Plan), wie der Ausdruck des AC-Plans sie durchläuft.</summary>
+    Public ReadOnly Property Wechselrichterliste() As List(Of Galnelio.ACAnschlussPlan.ItemWechselrichter)
+        Get
+            If m_ACAnschlussplan Is Nothing Then Return Nothing
+            Return m_ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem
+        End Get
+    End Property
+
     ''' <summary>Der Stromkreis einer Unterverteilung (getUnterverteilungByID).</summary>
     Public Function getStromkreisUVByID(ByVal p_ID As Integer) As Galnelio.ACAnschlussPlan.ItemUnterverteilung
         Return getUnterverteilungByID(p_ID)
