@@ -138,6 +138,12 @@ Partial Public Class Projekt
             End Get
         End Property
 
+        Public ReadOnly Property DCOptimiererTyp As Galnelio.Typ.SolarEdgeDCOptimizertyp
+            Get
+                Return OptimiereVorgabe_SolarEdge_DCOptimiererTyp
+            End Get
+        End Property
+
     End Class
 
     Private m_Einstellungen As AuslegungsEinstellungen
@@ -147,6 +153,13 @@ Partial Public Class Projekt
         Get
             If m_Einstellungen Is Nothing Then m_Einstellungen = New AuslegungsEinstellungen(Me)
             Return m_Einstellungen
+        End Get
+    End Property
+
+    ''' <summary>Die elektrischen Vorgaben der Auslegung (DC-Optimierer): die Einstellungen der Auslegung.</summary>
+    Public ReadOnly Property Elektrik() As AuslegungsEinstellungen
+        Get
+            Return Einstellungen
         End Get
     End Property
 
