@@ -138,6 +138,13 @@ Partial Public Class Projekt
             End Get
         End Property
 
+        ''' <summary>Die Einspeisebegrenzung der Ertragsberechnung: die Einspeiseregelung.</summary>
+        Public ReadOnly Property Einspeiisebegrenzung As Galnelio.Typ.Einspeiseregelung
+            Get
+                Return Einspeiseregelung
+            End Get
+        End Property
+
         Public ReadOnly Property DCOptimiererTyp As Galnelio.Typ.SolarEdgeDCOptimizertyp
             Get
                 Return OptimiereVorgabe_SolarEdge_DCOptimiererTyp
@@ -162,6 +169,11 @@ Partial Public Class Projekt
             Return Einstellungen
         End Get
     End Property
+
+    ''' <summary>Die Vorgaben der Ertragsberechnung (Einspeisebegrenzung): die Einstellungen der Auslegung.</summary>
+    Public Function getOptionsErtragsberechnung() As AuslegungsEinstellungen
+        Return Einstellungen
+    End Function
 
     ''' <summary>Die Stücklisten, die die Druckauswahl prüft.</summary>
     Public Property BillOfMaterials As Galnelio.Stueckliste.BillOfMaterials
