@@ -346,5 +346,30 @@ Partial Public Module ModPVscout
 
 #End Region ' testen
 
+   ''' <summary>
+   ''' Die Programmteile Verkabelungsplanung, Verschattung, Erweiterungen, iPad-Import und
+   ''' Speicher-Diagramm: freigeschaltet nur mit gültiger Lizenz der Vollversion
+   ''' (Galnelio.Lizenz.LizenzInfo.istVollversion), wie die Programmteile des Mandanten; ohne Lizenz
+   ''' ist keiner frei.
+   ''' </summary>
+   Private Function appVerkabelungsplanung() As Boolean
+      Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+   End Function
+
+   Private Function appVerschattung() As Boolean
+      Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+   End Function
+
+   Private Function appErweiterungen() As Boolean
+      Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+   End Function
+
+   Private Function appIpadImport() As Boolean
+      Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+   End Function
+
+   Private Function appAkkuDiagramm() As Boolean
+      Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+   End Function
 
 End Module
