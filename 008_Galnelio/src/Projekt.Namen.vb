@@ -550,11 +550,6 @@ Partial Public Class Projekt
         End Set
     End Property
 
-    ''' <summary>Die DC-Leistung der Anlage in kWp (Anlagenleistung_kWp: die Module aller Dächer).</summary>
-    Public Function getDcAnlagengroesse() As Double
-        Return Anlagenleistung_kWp
-    End Function
-
     ''' <summary>
     ''' Der Strompreis des Netzbezugs in ct/kWh, aus den Wirtschaftlichkeitsdaten (Eigenstromnutzung,
     ''' in Euro/kWh); ohne Wirtschaftlichkeitsdaten deren Vorgabe.
@@ -577,6 +572,48 @@ Partial Public Class Projekt
         If Wirtschaftlichkeit Is Nothing Then Return New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         Return Wirtschaftlichkeit
     End Function
+
+    ''' <summary>
+    ''' Das Einspeisemanagement des Projekts: ob die Einspeisung begrenzt wird
+    ''' (EinspeisebegrenzungAktiv) und nach welcher Regel (die Einspeiseregelung, wie die Einstellungen
+    ''' der Auslegung sie aus dem Wechselrichterfilter lesen).
+    ''' </summary>
+    Public Class EinspeisemanagementDaten
+
+        Private ReadOnly m_Projekt As Projekt
+
+        Public Sub New(ByVal p_Projekt As Projekt)
+            m_Projekt = p_Projekt
+        End Sub
+
+        Public ReadOnly Property Aktiv As Boolean
+            Get
+                Return m_Projekt.EinspeisebegrenzungAktiv
+            End Get
+        End Property
+
+        ''' <summary>Die Einspeiseregelung; Nothing ohne Wechselrichterfilter.</summary>
+        Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
+            Get
+                Return m_Projekt.Einstellungen.Einspeiseregelung
+            End Get
+        End Property
+
+        ''' <summary>Die Einspeiseregelung für Anzeige und Druck; keine, wenn keine gewählt ist.</summary>
+        Public ReadOnly Property Regelung As Galnelio.Typ.Einspeiseregelung
+            Get
+                If Einspeiseregelung Is Nothing Then Return Galnelio.Typ.Einspeiseregelung.KEINE_EINSPEISEREGELUNG
+                Return Einspeiseregelung
+            End Get
+        End Property
+
+    End Class
+
+    Public ReadOnly Property Einspeisemanagement As EinspeisemanagementDaten
+        Get
+            Return New EinspeisemanagementDaten(Me)
+        End Get
+    End Property
 
 #End Region
 
