@@ -39,7 +39,7 @@ Partial Public Class FrmModulverteiler
 #Region " click "
 
     Private Sub buEditNichtEigeneModul_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.setzeButtonsOverview(False)
+        Me.enableOverviewButtons(False)
         If Me.m_ModulverteilerListMelvaTo Is Nothing OrElse Me.lvListeCopy.SelectedItems(0) Is Nothing Then
             Me.m_aktuelzuEditierenderModulverteiler = Nothing
             Return
@@ -47,7 +47,7 @@ Partial Public Class FrmModulverteiler
             For Each modul As Galnelio.Artikel.Modulverteiler In Me.m_ModulverteilerListMelvaTo
                 If String.Equals(modul.Bezeichnung, Me.lvListeCopy.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(modul.Id.ToString(), Me.lvListeCopy.SelectedItems(0).SubItems(2).Text) Then
                     Me.m_aktuelzuEditierenderModulverteiler = modul
-                    Me.editierenModulverteiler(modul)
+                    Me.schreibeWerte(modul)
                     Me.toolTextLabel.Text = "STR_ModulBearbeitungfehlgeschlagen"
                     Me.m_aktuelzuEditierenderModulverteiler = Nothing
                     Return
@@ -80,14 +80,14 @@ Partial Public Class FrmModulverteiler
                 Next
             Next
         End If
-        Path = Folders.Galnelio
+        Path = ModPfadangaben.getPfadAnwenderDaten()
 
         d = New SaveFileDialog
         Dim Fileinfo As System.IO.FileInfo = New System.IO.FileInfo(Path)
-        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
-            System.IO.Directory.CreateDirectory(Folders.Galnelio)
+        If Not System.IO.Directory.Exists(ModPfadangaben.getPfadAnwenderDaten()) Then
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getPfadAnwenderDaten())
         End If
-        res = Folders.Galnelio
+        res = ModPfadangaben.getPfadAnwenderDaten()
         d.Title = Me.m_toString("STR_ExportModulverteiler")
         d.InitialDirectory = res
         d.Filter = Me.m_toString("STR_FilterModulverteiler")
@@ -123,11 +123,11 @@ Partial Public Class FrmModulverteiler
         Dim countV As Integer
 
         importList = New List(Of Galnelio.Artikel.Modulverteiler)
-        If Not System.IO.Directory.Exists(Folders.Galnelio) Then
-            System.IO.Directory.CreateDirectory(Folders.Galnelio)
+        If Not System.IO.Directory.Exists(ModPfadangaben.getPfadAnwenderDaten()) Then
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getPfadAnwenderDaten())
         End If
         d = New OpenFileDialog
-        d.InitialDirectory = Folders.Galnelio
+        d.InitialDirectory = ModPfadangaben.getPfadAnwenderDaten()
         d.Filter = Me.m_toString("STR_FilterModulverteiler")
 
         If d.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -170,7 +170,7 @@ Partial Public Class FrmModulverteiler
                 Me.setStatus(Me.m_toString("STR_ModulverteilerImportiert"))
             Next
         End If
-        Me.aktualisiereListen()
+        Me.fillListViews()
     End Sub
 
     Protected Sub lvListeImportExport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -196,9 +196,9 @@ Partial Public Class FrmModulverteiler
     Protected Sub lvListeOverview_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Not Me.buEditNichtEigeneModul Is Nothing AndAlso Not Me.buDeleteNichtEigeneModule Is Nothing AndAlso Not Me.pOverview Is Nothing Then
             If Me.lvListeOverview.SelectedItems.Count > 0 Then
-                Me.setzeButtonsOverview(True)
+                Me.enableOverviewButtons(True)
             Else
-                Me.setzeButtonsOverview(False)
+                Me.enableOverviewButtons(False)
             End If
         End If
     End Sub

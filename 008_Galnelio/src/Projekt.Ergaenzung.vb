@@ -15,4 +15,214 @@ Partial Public Class Projekt
     ''' </summary>
     Public Property BillofMaterialsSpeicher As Galnelio.Stueckliste.BillOfMaterialsListe
 
+    ' Werte, die die Screens, die Auslegung und die Ausdrucke am Projekt setzen und lesen und die
+    ' das Projekt für sie hält.
+
+    ''' <summary>Die Performance Ratio, mit der der Wechselrichterfilter rechnet (Faktor, 0: nicht gesetzt).</summary>
+    Public Property PerformanceRatio As Decimal
+
+    ''' <summary>Die Spalten des Auftrags, wie der Wechselrichterfilter sie prüft.</summary>
+    Public Property Auftragsnummer As Integer
+    Public Property Auftragsposition As Integer
+
+    Public Property Ueberdimensionierung As Boolean
+    Public Property Stromspeicher As String
+    Public Property mit_HT_ST As Boolean
+    Public Property isBodenanlage As Boolean
+    Public Property Speicherkapazitaet As Decimal
+    Public Property AnzahlStraenge As Integer
+    Public Property SpeicherFoerderung As Boolean
+    Public Property Nulleinspeisung As Boolean
+    Public Property Stromverbrauchsdeckung As Decimal
+    Public Property Versorgungsgrad As Decimal
+
+    ''' <summary>Die Vorgaben der Speicherdimensionierung (Abweichung und WeNr in Prozent).</summary>
+    Public Property Dimensionieren As Boolean
+    Public Property Abweichung As Decimal
+    Public Property WeNr As Decimal
+
+    ''' <summary>Lade-Wirkungsgrad und Entladetiefe des Speichers in Prozent, wie die Speicherpräsentation sie liest.</summary>
+    Public m_Ladewirkungsgrad As Decimal
+    Public m_Entladetiefe As Decimal
+
+    ''' <summary>Die Vorgaben der Satellitenberechnung und der Akkuleistung (in Prozent).</summary>
+    Public Property Satellitenberechnung As Boolean
+    Public Property SatellitenAbschaltursache As Decimal
+    Public Property AkkuLeistungUebereinstimmung As Decimal
+
+    ''' <summary>Der Faktor, mit dem das Lastprofil skaliert wird.</summary>
+    Public Property Lastgangfaktor As Decimal = 1D
+
+    ''' <summary>Die Leistungsgrenzen der Wechselrichter, die Blindleistung liefern.</summary>
+    Public Property MinLeisgungsBlindleistung As Decimal
+    Public Property MaxLeisgungsBlindleistung As Decimal
+    Public Property RestMaxLeisgungsBlindleistung As Decimal
+
+    Public Property FacReduc9PZ As Decimal
+
+    ''' <summary>Auflast und Gebäude für die Statik.</summary>
+    Public Property AuflastBerechnen As Boolean
+    Public Property Auflast_kN_pro_m2 As Decimal
+    Public Property MaxAuflast As Decimal
+    Public Property StatikAktiv As Boolean
+    Public Property Gebaeudehoehe As Decimal
+    Public Property Gebaeudebreite As Decimal
+    Public Property IsWandhaken As Boolean
+    Public Property IstFlachdach As Boolean
+    Public Property Bearbeitungsstand As Integer
+    Public Property Sonnenazimuth_Grad As Decimal
+    Public Property VerschattungBerechnet As Boolean
+    Public Property g_gk As Boolean
+
+    ''' <summary>Die Ballastberechnung des Velterex-Gestells.</summary>
+    Public Property VelterexBallastBerechnet As Boolean
+    Public Property VelterexFlaechenlast As Decimal
+    Public Property VelterexBallast As Decimal
+
+    ''' <summary>Ob seit dem Laden eine der Datenbanken geändert wurde.</summary>
+    Public Property ModuldatenbankGeaendert As Boolean
+    Public Property WechselrichterdatenbankGeaendert As Boolean
+    Public Property ArtikeldatenbankGeaendert As Boolean
+
+    ''' <summary>Der Hintergrundprozess der laufenden Auslegung.</summary>
+    Public Property BackgroundWorker_Auslegung As System.ComponentModel.BackgroundWorker
+
+    ''' <summary>Die Kombinationen der manuellen Nachverschaltung und der Speicherauswahl.</summary>
+    Public Property ManuelleKombinationen As Galnelio.Auslegung.Kombination.DataList
+    Public Property PvSpeicherKombinationen As Galnelio.Auslegung.Kombination.DataList
+    Public Property NachverschaltungKombinationLISTE As Galnelio.Auslegung.Kombination.DataList
+    Public Property NachverschaltungKombination As Galnelio.Auslegung.Kombination.Data
+    Public Property DataList_withOption As Galnelio.Auslegung.Kombination.DataList
+
+    ''' <summary>Ergebnisse der Berechnung, die beim Zurücksetzen der Kombinationen verworfen werden.</summary>
+    Public Property Ergebnisse As Object
+    Public Property Ausruestung As Object
+    Public Property Ertrag As Object
+    Public Property Verschaltung As Object
+    Public Property Bedarfsliste As Object
+    Public Property ProjektAuswahl As Object
+
+    ''' <summary>
+    ''' Die Einstellungen der Auslegung, die das Projekt hält: Konsistenzlastgang erzwingen, ob die
+    ''' Speicherkapazitäten erweitert sind, und die Vorgaben, die es aus dem Wechselrichterfilter liest
+    ''' (Einspeiseregelung, SolarEdge-DC-Optimierer) und aus der Einspeisebegrenzung.
+    ''' </summary>
+    Public Class AuslegungsEinstellungen
+
+        Private ReadOnly m_Projekt As Projekt
+
+        Public Sub New(ByVal p_Projekt As Projekt)
+            m_Projekt = p_Projekt
+        End Sub
+
+        Public Property KonsistenzlastgangErzwingen As Boolean
+        Public Property SpeicherKapazitaetenErweitert As Galnelio.Typ.EntscheidungErweitert
+
+        Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
+            Get
+                If m_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
+                Return m_Projekt.FilterWechselrichter.Einspeiseregelung
+            End Get
+        End Property
+
+        Public ReadOnly Property EinspeiseregelungAktiv As Boolean
+            Get
+                Return m_Projekt.EinspeisebegrenzungAktiv
+            End Get
+        End Property
+
+        Public ReadOnly Property OptimiereVorgabe_SolarEdge_DCOptimiererTyp As Galnelio.Typ.SolarEdgeDCOptimizertyp
+            Get
+                If m_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
+                Return m_Projekt.FilterWechselrichter.DCOptimizerTyp
+            End Get
+        End Property
+
+    End Class
+
+    Private m_Einstellungen As AuslegungsEinstellungen
+
+    ''' <summary>Die Einstellungen der Auslegung (beim ersten Lesen angelegt).</summary>
+    Public ReadOnly Property Einstellungen() As AuslegungsEinstellungen
+        Get
+            If m_Einstellungen Is Nothing Then m_Einstellungen = New AuslegungsEinstellungen(Me)
+            Return m_Einstellungen
+        End Get
+    End Property
+
+    ''' <summary>Die Stücklisten, die die Druckauswahl prüft.</summary>
+    Public Property BillOfMaterials As Galnelio.Stueckliste.BillOfMaterials
+    Public Property CustomBillOfMaterialOrganizerARP As Galnelio.Stueckliste.BillOfMaterials
+
+    ''' <summary>Der Protokollschreiber für die Fehler der Stücklistenberechnung.</summary>
+    Private Shared ReadOnly logger As New Galnelio.Log.Logger
+
+    ''' <summary>Die tiefste und die höchste Modultemperatur der Auslegung (TemperaturMin/TemperaturMax).</summary>
+    Private Function GibMinimaleTemperatur() As Decimal
+        Return TemperaturMin
+    End Function
+
+    Private Function GibMaximaleTemperatur() As Decimal
+        Return TemperaturMax
+    End Function
+
+    ''' <summary>Das (aktive) Wechselrichter-/Speicherpaket mit der Artikelnummer aus der Datenbank; Nothing ohne.</summary>
+    Private Function GibSpeicherpaket(ByVal p_Artikelnummer As String) As PVscout.Artikel.Wechselrichterpaket
+        Return ModPVscout.getWechselrichterpakete(p_Artikelnummer)
+    End Function
+
+    ''' <summary>Der Speicher mit der Artikelnummer aus der Akku-Datenbank; Nothing ohne.</summary>
+    Private Function GibPvSpeicher(ByVal p_Artikelnummer As String) As Galnelio.Artikel.PvSpeicher
+        Dim liste As List(Of Galnelio.Artikel.PvSpeicher) = ModPVscout.getAkkuDatabase()
+        If liste Is Nothing Then Return Nothing
+        For Each speicher As Galnelio.Artikel.PvSpeicher In liste
+            If speicher.Artikelnummer = p_Artikelnummer Then Return speicher
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Die Peripherie (Stelle der DC-Kette: PV, MV1, YST, MV2, DCF, WR), an der eine Kabelstrecke
+    ''' beginnt (Von) oder endet (Nach): die gemeinsame Instanz des Index, mit der die Strecke sie hält.
+    ''' </summary>
+    Private Shared Function getPerepherie(ByVal p_Index As Galnelio.Typ.PerepherieIndex) As Galnelio.Typ.PerepherieIndex
+        Return p_Index
+    End Function
+
+    ''' <summary>Die Fehlerart der Meldungen, die beim Einlesen automatisch entstehen (Schlüssel).</summary>
+    Private Const cst_Fehler_automatisch As String = "cst_Fehler_automatisch"
+
+    ''' <summary>
+    ''' Die Fehlermeldung beim Einlesen einer Projektdatei: sie geht mit Titel, Fehlerart und Text
+    ''' ins Fehlerprotokoll.
+    ''' </summary>
+    Private NotInheritable Class GlobalServiceManager
+
+        Private Sub New()
+        End Sub
+
+        Public Shared ReadOnly ExceptionMgr As New ExceptionManager
+
+        Public Class ExceptionManager
+            Public Sub CreateException(ByVal p_Titel As String, ByVal p_Art As String, ByVal p_Text As String)
+                Galnelio.Log.Log.Add(p_Titel & " (" & p_Art & "): " & p_Text)
+            End Sub
+        End Class
+
+    End Class
+
+    ''' <summary>
+    ''' Die Dachausrichtung, die ein Dach ohne Ausrichtung in der Projektdatei bekommt: die
+    ''' Vorgabe der Programmeinstellungen (defaultDachAusrichtung, in Grad); ohne Zahl dort 0 (Süden).
+    ''' </summary>
+    Public Shared ReadOnly Property ausrichtung_default As Single
+        Get
+            Dim wert As Single
+            If ModPVscout.g_SettingsApplication IsNot Nothing AndAlso Single.TryParse(ModPVscout.g_SettingsApplication.defaultDachAusrichtung, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, wert) Then
+                Return wert
+            End If
+            Return 0
+        End Get
+    End Property
+
 End Class

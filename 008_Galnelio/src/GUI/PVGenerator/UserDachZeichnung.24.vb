@@ -14,11 +14,11 @@ Partial Public Class UserDachZeichnung
         Dim modulflaecheQm As Double = 0
 
         For Each statikfeld As PVscout.Gestellsystem.StatischesModulfeld In StatikModulfelder
-            modulflaecheQm += statikfeld.Modulflaeche
+            modulflaecheQm += statikfeld.GeneratorFlaeche_m2
         Next
         anzahlHaken = 0
 
-        For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In Roof1.RafterPoints
+        For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In Roof1.RoofElemente.RafterPoints
             If rafter.RafterAmDach Then
                 anzahlHaken += 1
             End If

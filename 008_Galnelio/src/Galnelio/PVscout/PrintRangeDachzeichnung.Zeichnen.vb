@@ -22,6 +22,40 @@ Partial Public Class PrintRangeDachzeichnung
         End Using
     End Sub
 
+    ''' <summary>Die Legende der Strangverschaltung in ihrem Kasten, wie druckeLegendeStrangverschaltung.</summary>
+    Private Function druckeStrangverschaltung(ByVal p_printingArea As RectangleF, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung) As RectangleF
+        Return Me.druckeLegendeStrangverschaltung(p_printingArea, p_DDZ)
+    End Function
+
+    ''' <summary>Die Schrift der Legenden und Infoblöcke, wie FontStandard.</summary>
+    Private Function getStandardSchrift() As Font
+        Return Me.FontStandard
+    End Function
+
+    ''' <summary>Die Schrift der Überschriften der Blöcke, wie FontUeberschrift.</summary>
+    Private Function getUeberschriftSchrift() As Font
+        Return Me.FontUeberschrift
+    End Function
+
+    ''' <summary>Die fette Schrift der Kopfzeile eines Blocks, wie FontFat (die Schrift der Blocküberschriften).</summary>
+    Private ReadOnly Property FontFatHead() As Font
+        Get
+            Return Me.FontFat
+        End Get
+    End Property
+
+    ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
+    Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
+        Dim winkel As Double = p_winkel Mod 360
+        If winkel < 0 Then winkel += 360
+        Return winkel
+    End Function
+
+    ''' <summary>Verschiebt den Umriss eines Objekts in Druckkoordinaten, wie drucke_Dachzeichnung_convertPts.</summary>
+    Private Sub verschiebePfad(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_path As Drawing2D.GraphicsPath)
+        drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_path)
+    End Sub
+
     ''' <summary>Ein Teil der Zeichnung in Druckkoordinaten (die Grundform der Überladungen, die es danach füllen und umranden).</summary>
     Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_pathObjekt As Drawing2D.GraphicsPath)
         drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_pathObjekt)

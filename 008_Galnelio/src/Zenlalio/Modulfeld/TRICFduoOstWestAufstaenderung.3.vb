@@ -136,13 +136,13 @@ Namespace Zenlalio.Modulfeld
                     Case PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
                 End Select
                 Dim anzahlBallastSetzen As Double = Gestellsystem.anzahlBallastSetzenProModul(
-                    modulgruppe.Bereich, Windzone, CType(Roofelemente, S.RoofElemente).parentRoof.Gebaeudehoehe / 1000,
+                    modulgruppe.Bereich, Gestellsystem.Windlastzone, CType(Roofelemente, S.RoofElemente).parentRoof.Gebaeudehoehe / 1000,
                     Gestellsystem.PoleDistance, Gestellsystem.Ballast_RandabstandNotwendigZuAeussersterStuetze,
                     Gestellsystem.Aufstellwinkel
                     )
                 ' Round to two decimals also rounds halves to even.
-                bla.MaxWeightInKg = Round(anzahlBallastSetzen, 2)
-                bla.WegbeiwertCategory = category
+                bla.Ballast_kg = Round(anzahlBallastSetzen, 2)
+                bla.KennzeichnungsFarbe = category
                 bla.Bezeichnung = Translator.Translate("")
 
                 ' Each module gets its own new Ballastierung object, so no two modules share one.
