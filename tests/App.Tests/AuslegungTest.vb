@@ -134,4 +134,17 @@ Public Class AuslegungTest
         Assert.Equal(0D, Leitungswiderstand.getLeitungswiderstand_Ohm(50D, 0D, Kabelmaterial.KUPFER))
     End Sub
 
+    ''' <summary>
+    ''' Performance Ratio = Ertrag / (Einstrahlung * Fläche * Wirkungsgrad).
+    ''' Zwei Stunden-Zeitschritte zu 800 und 200 W/m² (60 min): H = 1000 Wh/m²; 10 Module zu
+    ''' 1,0 m x 1,7 m: A = 17 m²; eta 0,2: möglich 1000 * 17 * 0,2 = 3400 Wh; Ertrag 2720 Wh gibt 0,8.
+    ''' Ohne Einstrahlung gibt es keine Ratio (0).
+    ''' </summary>
+    <Fact>
+    Public Sub PerformanceRatioIstErtragDurchMoeglicheEnergie()
+        Dim pr As Double = Galnelio.Berechnung.Elektrik.Performanceratio.getPerformanceRatio(2720.0, New List(Of Double) From {800.0, 200.0}, 10, 0.2, 1700.0, 1000.0, 60.0)
+        Assert.Equal(0.8, pr, 9)
+        Assert.Equal(0.0, Galnelio.Berechnung.Elektrik.Performanceratio.getPerformanceRatio(2720.0, New List(Of Double), 10, 0.2, 1700.0, 1000.0, 60.0))
+    End Sub
+
 End Class

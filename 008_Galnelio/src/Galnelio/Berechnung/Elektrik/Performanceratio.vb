@@ -17,12 +17,12 @@ Namespace Galnelio.Berechnung.Elektrik
         ''' <param name="p_Eta_absolut">Modulwirkungsgrad unter STC (0,2 für 20 %).</param>
         ''' <param name="p_Laenge_mm">Modullänge in mm.</param>
         ''' <param name="p_Breite_mm">Modulbreite in mm.</param>
-        ''' <param name="p_Zeitschritt">Länge eines Zeitschritts (Minuten bei Zeitschritten; 1 bei Häufigkeiten, deren Einträge Stunden je Klasse sind).</param>
+        ''' <param name="p_Zeitschritt_Minuten">Länge eines Zeitschritts in Minuten.</param>
         ''' <returns>Die PR als Anteil (0,8 für 80 %); 0 ohne eingestrahlte Energie.</returns>
         Public Shared Function getPerformanceRatio(ByVal p_Ertrag_Wh As Double, ByVal p_Einstrahlung_W_pro_qm As IEnumerable(Of Double), ByVal p_AnzahlModule As Integer,
-                                                   ByVal p_Eta_absolut As Double, ByVal p_Laenge_mm As Double, ByVal p_Breite_mm As Double, ByVal p_Zeitschritt As Double) As Double
+                                                   ByVal p_Eta_absolut As Double, ByVal p_Laenge_mm As Double, ByVal p_Breite_mm As Double, ByVal p_Zeitschritt_Minuten As Double) As Double
             If p_Einstrahlung_W_pro_qm Is Nothing Then Return 0
-            Dim stunden As Double = If(p_Zeitschritt = 1.0, 1.0, p_Zeitschritt / 60.0)
+            Dim stunden As Double = p_Zeitschritt_Minuten / 60.0
             Dim einstrahlung_Wh_pro_qm As Double = p_Einstrahlung_W_pro_qm.Sum() * stunden
             Dim flaeche_qm As Double = p_AnzahlModule * p_Laenge_mm / 1000.0 * p_Breite_mm / 1000.0
             Dim moeglich_Wh As Double = einstrahlung_Wh_pro_qm * flaeche_qm * p_Eta_absolut
@@ -30,10 +30,14 @@ Namespace Galnelio.Berechnung.Elektrik
             Return p_Ertrag_Wh / moeglich_Wh
         End Function
 
-        Public Shared Function getPerformanceRatio(ByVal p_Ertrag_Wh As Double, ByVal p_Einstrahlung As Integer(), ByVal p_AnzahlModule As Integer,
+        ''' <summary>
+        ''' Die Form für Einstrahlungshäufigkeiten (ErtragsberechnungHaufigkeiten): Eintrag i zählt die
+        ''' Zeit in der Einstrahlungsklasse i. Die Klassen (ihre Einstrahlung in W/m²) liegen nicht vor,
+        ''' so dass sich die eingestrahlte Energie nicht bilden lässt: diese Form gibt 0.
+        ''' </summary>
+        Public Shared Function getPerformanceRatio(ByVal p_Ertrag_Wh As Double, ByVal p_Haeufigkeiten As Integer(), ByVal p_AnzahlModule As Integer,
                                                    ByVal p_Eta_absolut As Double, ByVal p_Laenge_mm As Double, ByVal p_Breite_mm As Double, ByVal p_Zeitschritt As Double) As Double
-            If p_Einstrahlung Is Nothing Then Return 0
-            Return getPerformanceRatio(p_Ertrag_Wh, p_Einstrahlung.Select(Function(w) CDbl(w)), p_AnzahlModule, p_Eta_absolut, p_Laenge_mm, p_Breite_mm, p_Zeitschritt)
+            Return 0
         End Function
 
     End Class
