@@ -97,6 +97,37 @@ Namespace Galnelio.Auslegung.Kombination
             End Get
         End Property
 
+        ' Die Ergebnisse der Speicherrechnung für die Verbrauchsübersicht (FrmPvSpeicherVerbrauchInfo),
+        ' mit und ohne PV-Speicher; die Anteile als Bruch (0,354 für 35,4 %), die Energien in kWh. Mit
+        ' Speicher sind Eigenverbrauchs- und Autarkiequote die der Kombination.
+        Public Property EigenverbrauchsQuote_Absolut As Double
+            Get
+                Return Eigenverbrauchsanteil
+            End Get
+            Set(value As Double)
+                Eigenverbrauchsanteil = value
+            End Set
+        End Property
+
+        Public Property AutakieGrad_Absolut As Double
+            Get
+                Return Autarkiequote
+            End Get
+            Set(value As Double)
+                Autarkiequote = value
+            End Set
+        End Property
+
+        Public Property DirektVerbrauch_kWh As Double
+        Public Property EingespeistNetz_kWh As Double
+        Public Property BezogenNetz_kWh As Double
+        Public Property SpeicherVerluste_kWh As Double
+        Public Property EigenverbrauchsQuoteOhnePVSpeicher_Absolut As Double
+        Public Property AutakieGradOhnePVSpeicher_Absolut As Double
+        Public Property DirektVerbrauchOhnePVSpeicher_kWh As Double
+        Public Property EingespeisstNetzOhnePVSpeicher_kWh As Double
+        Public Property BezogenNetzOhnePVSpeicher_kWh As Double
+
     End Class
 
 End Namespace
