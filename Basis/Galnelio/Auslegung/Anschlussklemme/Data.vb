@@ -27,6 +27,13 @@ Namespace Galnelio.Auslegung.Anschlussklemme
             End Get
         End Property
 
+        ''' <summary>
+        ''' Spannungsabfall und Wirkwiderstand der Leitung an der Klemme, wie die Spannungsfall-Rechnung
+        ''' der Verkabelung (ModPVscout.54) sie liest; 0, solange sie keiner setzt.
+        ''' </summary>
+        Public Property Spannungsabfall As Decimal
+        Public Property Wirkwiederstand As Decimal
+
         ''' <summary>Module je Strang der Klemme, wie der DC-Plan einen Wechselrichtereingang liest.</summary>
         Public ReadOnly Property AnzahlModule As Integer
             Get

@@ -7,6 +7,23 @@ Namespace Galnelio.Auslegung.Verkabelung
         Public Property KabelStreckeListeArr As StreckeListeArray
         Public Property SteckerBuchseListe As Galnelio.Artikel.SteckerBuchseListe
 
+        ''' <summary>Die Stecker-und-Buchse-Paare unter dem Namen, unter dem die Steckerliste (Projekt.11) sie setzt.</summary>
+        Public Property SteckerBuchsen As Galnelio.Artikel.SteckerBuchseListe
+            Get
+                Return SteckerBuchseListe
+            End Get
+            Set(value As Galnelio.Artikel.SteckerBuchseListe)
+                SteckerBuchseListe = value
+            End Set
+        End Property
+
+        ''' <summary>Die Streckenlisten der Verkabelung unter dem Namen der Steckerliste.</summary>
+        Public ReadOnly Property StreckenListe As StreckeListeArray
+            Get
+                Return KabelStreckeListeArr
+            End Get
+        End Property
+
         ''' <summary>
         ''' Die Streckenlisten nach ihrem Startpunkt (PerepherieIndex, wie StreckeList.StartIndex =
         ''' PerepherieIndex.getWert); ein Startpunkt ohne Liste gibt Nothing.

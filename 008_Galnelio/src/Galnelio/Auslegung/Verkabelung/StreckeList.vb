@@ -39,6 +39,11 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return Nothing
         End Function
 
+        ''' <summary>Die Strecken der Liste.</summary>
+        Public Function getStrecken() As List(Of IStrecke)
+            Return Strecken
+        End Function
+
         Public Sub addStrecke(ByVal p_Strecke As IStrecke)
             Strecken.Add(p_Strecke)
         End Sub

@@ -29,6 +29,10 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return StreckeListen.Find(Function(l) l IsNot Nothing AndAlso l.StartIndex = p_StartIndex)
         End Function
 
+        Public Function ToArray() As StreckeList()
+            Return StreckeListen.ToArray()
+        End Function
+
         Public Function getkabelstreckenlistenarr() As StreckeList()
             Return StreckeListen.ToArray()
         End Function
