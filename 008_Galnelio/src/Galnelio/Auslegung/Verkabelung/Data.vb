@@ -17,6 +17,13 @@ Namespace Galnelio.Auslegung.Verkabelung
             End Set
         End Property
 
+        ''' <summary>Die Streckenlisten der Verkabelung unter dem Namen der Stückliste (Projekt.9).</summary>
+        Public ReadOnly Property Kabellisten As StreckeListeArray
+            Get
+                Return KabelStreckeListeArr
+            End Get
+        End Property
+
         ''' <summary>Die Streckenlisten der Verkabelung unter dem Namen der Steckerliste.</summary>
         Public ReadOnly Property StreckenListe As StreckeListeArray
             Get

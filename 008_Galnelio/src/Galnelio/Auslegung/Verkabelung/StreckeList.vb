@@ -39,6 +39,12 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return Nothing
         End Function
 
+        Public ReadOnly Property InArray As IStrecke()
+            Get
+                Return Strecken.ToArray()
+            End Get
+        End Property
+
         ''' <summary>Die Strecken der Liste.</summary>
         Public Function getStrecken() As List(Of IStrecke)
             Return Strecken

@@ -29,6 +29,12 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return StreckeListen.Find(Function(l) l IsNot Nothing AndAlso l.StartIndex = p_StartIndex)
         End Function
 
+        Public ReadOnly Property InArray As StreckeList()
+            Get
+                Return StreckeListen.ToArray()
+            End Get
+        End Property
+
         Public Function ToArray() As StreckeList()
             Return StreckeListen.ToArray()
         End Function
