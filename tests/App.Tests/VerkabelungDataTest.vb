@@ -27,4 +27,22 @@ Public Class VerkabelungDataTest
         Assert.Equal(0, New Data().Kabelstrecken.Count)
     End Sub
 
+    ''' <summary>
+    ''' Eine Strecke gibt ihre Stationen als die geteilten PerepherieIndex-Instanzen und den
+    ''' Widerstand von Hin- und Rückleiter: R = 2 * 50 m / (4 mm² * 56) = 100 / 224 = 0,4464 Ohm.
+    ''' Ohne Kabel gibt es keinen Widerstand (0).
+    ''' </summary>
+    <Fact>
+    Public Sub StationenUndWiderstandEinerStrecke()
+        Dim liste As New StreckeList(PerepherieIndex.WR.getWert(), PerepherieIndex.DCF.getWert())
+        Assert.Same(PerepherieIndex.WR, liste.Von)
+        Assert.Same(PerepherieIndex.DCF, liste.Nach)
+
+        Dim kabel As New PVscout.Artikel.KabelStrecke()
+        kabel.Nennquerschnitt_mm2 = 4D
+        Dim strecke As New Galnelio.Auslegung.Verkabelung.Strecke(kabel, 50D, Stecker.STECKER, Galnelio.Typ.Strecke.METERWARE, Anschluss.KLEMME, 1)
+        Assert.Equal(100D / 224D, strecke.getWiderstand_Ohm())
+        Assert.Equal(0D, New Galnelio.Auslegung.Verkabelung.Strecke().getWiderstand_Ohm())
+    End Sub
+
 End Class

@@ -48,6 +48,29 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return StreckenTyp
         End Function
 
+        ''' <summary>Art der Strecke und Steckerseite unter den Namen der Verkabelungszeile.</summary>
+        Public ReadOnly Property Typ As Galnelio.Typ.Strecke
+            Get
+                Return StreckenTyp
+            End Get
+        End Property
+
+        Public ReadOnly Property SteckerTyp As Galnelio.Typ.Stecker
+            Get
+                Return Stecker
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Widerstand von Hin- und Rückleiter der Strecke, R = 2·L / (A·κ) mit Kupfer, wie
+        ''' PVscout.Artikel.KabelStrecke ihn rechnet: 50 m, 4 mm², κ 56 geben 100 / 224 ≈ 0,446 Ω.
+        ''' Ohne Kabel oder Querschnitt 0.
+        ''' </summary>
+        Public Function getWiderstand_Ohm() As Decimal
+            If Kabel Is Nothing OrElse Kabel.Nennquerschnitt_mm2 <= 0 Then Return 0D
+            Return 2 * EinfacheLaenge_m / (Kabel.Nennquerschnitt_mm2 * CDec(Galnelio.Typ.Kabelmaterial.KUPFER.Kappa_m_pro_ohm_qmm))
+        End Function
+
         ''' <summary>Der Nennquerschnitt des Kabels der Strecke in mm² (0 ohne Kabel).</summary>
         Public Function getQuerschnitt() As Decimal
             If Kabel Is Nothing Then Return 0D
