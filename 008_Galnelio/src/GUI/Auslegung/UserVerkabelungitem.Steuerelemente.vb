@@ -24,6 +24,10 @@ Partial Public Class UserVerkabelungitem
     Friend WithEvents picKabelMV1toYStecker As New Galnelio.Controls.PictureBox With {.Name = "picKabelMV1toYStecker", .Visible = False}
     Friend WithEvents picDCtoMV1Kabel As New Galnelio.Controls.PictureBox With {.Name = "picDCtoMV1Kabel", .Visible = False}
     Friend WithEvents PictureBox3 As New Galnelio.Controls.PictureBox With {.Name = "PictureBox3", .Visible = False}
+    Friend WithEvents openVerkabelungDCTrennschalterbisMV1 As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungDCTrennschalterbisMV1", .Visible = False}
+    Friend WithEvents openVerkabelungMV1bisYStecker As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungMV1bisYStecker", .Visible = False}
+    Friend WithEvents openInverkabelungMV1zuYStecker As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuYStecker", .Visible = False}
+    Friend WithEvents openInverkabelungMV1zuMV1 As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuMV1", .Visible = False}
     Friend WithEvents labKabelInfo As New System.Windows.Forms.Label With {.Name = "labKabelInfo", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp1 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp1", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp2 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp2", .Visible = False, .AutoSize = True}
