@@ -34,5 +34,29 @@ Partial Public Class UserVerkabelungitem
     Friend WithEvents m_infostrangMpp3 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp3", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp4 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp4", .Visible = False, .AutoSize = True}
 
+    ''' <summary>
+    ''' Setzt einen neuen Tooltip mit p_Text auf das Steuerelement der Zeile namens p_Name (wie
+    ''' setToolTip ihn einstellt) und gibt ihn zurück, damit die Zeile ihn später entfernen kann.
+    ''' Ohne ein Steuerelement dieses Namens bleibt der Tooltip leer.
+    ''' </summary>
+    Private Function addToolTipp(ByVal p_Name As String, ByVal p_Text As String) As ToolTip
+        Dim tt As New ToolTip
+        Dim treffer As Control() = Me.Controls.Find(p_Name, True)
+        If treffer.Length > 0 Then setToolTip(tt, treffer(0), p_Text)
+        Return tt
+    End Function
+
+    ''' <summary>Der Tooltiptext der Strecke ab der Station p_StartId (gettooltiptext).</summary>
+    Private Function getToolTip(ByVal p_StartId As Galnelio.Typ.PerepherieIndex) As String
+        Return gettooltiptext(p_StartId)
+    End Function
+
+    ''' <summary>True, wenn der Mauszeiger innerhalb des Steuerelements p_Sender steht.</summary>
+    Private Function mouseIsInside(ByVal p_Sender As Object) As Boolean
+        Dim steuerelement As Control = TryCast(p_Sender, Control)
+        If steuerelement Is Nothing Then Return False
+        Return steuerelement.RectangleToScreen(steuerelement.ClientRectangle).Contains(Cursor.Position)
+    End Function
+
 End Class
 End Namespace
