@@ -483,6 +483,49 @@ Namespace Galnelio.Auslegung
 
         ''' <summary>Die Auslegungszeile zeichnet bei gesetztem Wert die Variante mit Y-Stecker (doPaintVerschaltung).</summary>
         Public Property NurWechselrichter As Boolean
+
+#Region "Strecken zwischen den Stationen"
+        ''' <summary>
+        ''' Die Strecken der Verkabelung von der Station p_Von (zum Wechselrichter hin) zur Station p_Nach,
+        ''' als Datensätze der Auslegung; Nothing, wenn die Verkabelung keine solche Streckenliste hat.
+        ''' </summary>
+        Private Function getStrecken(ByVal p_Von As Galnelio.Typ.PerepherieIndex, ByVal p_Nach As Galnelio.Typ.PerepherieIndex) As List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+            If Verkabelung Is Nothing OrElse Verkabelung.KabelStreckeListeArr Is Nothing Then Return Nothing
+            For Each liste As Galnelio.Auslegung.Verkabelung.StreckeList In Verkabelung.KabelStreckeListeArr.StreckeListen
+                If liste Is Nothing OrElse liste.StartIndex <> p_Von.getWert() OrElse liste.EndIndex <> p_Nach.getWert() Then Continue For
+                Dim result As New List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+                For Each strecke As Galnelio.Interface.Elektrik.IStrecke In liste.Strecken
+                    result.Add(If(strecke Is Nothing, Nothing, strecke.KonvertiereZuIStrecke()))
+                Next
+                Return result
+            Next
+            Return Nothing
+        End Function
+
+        Private Function getErsteStrecke(ByVal p_Von As Galnelio.Typ.PerepherieIndex, ByVal p_Nach As Galnelio.Typ.PerepherieIndex) As Galnelio.Auslegung.Verkabelung.Strecke
+            Dim strecken As List(Of Galnelio.Auslegung.Verkabelung.Strecke) = getStrecken(p_Von, p_Nach)
+            If strecken Is Nothing OrElse strecken.Count = 0 Then Return Nothing
+            Return strecken(0)
+        End Function
+
+        ''' <summary>Die Strecken vom ersten Modulverteiler zu den Modulen.</summary>
+        Public Function getMV1ToPV() As List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+            Return getStrecken(Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.PV)
+        End Function
+
+        ''' <summary>Die Strecke vom Wechselrichter zum ersten Modulverteiler.</summary>
+        Public Function getKWRToMV1() As Galnelio.Auslegung.Verkabelung.Strecke
+            Return getErsteStrecke(Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.MV1)
+        End Function
+
+        ''' <summary>Die Strecke vom ersten zum zweiten Modulverteiler.</summary>
+        Public ReadOnly Property KabelMV1zuMV2 As Galnelio.Auslegung.Verkabelung.Strecke
+            Get
+                Return getErsteStrecke(Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.MV2)
+            End Get
+        End Property
+#End Region
+
     End Class
 
 End Namespace
