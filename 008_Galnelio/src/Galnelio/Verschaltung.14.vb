@@ -45,7 +45,7 @@ Partial Public Class Verschaltung
                 ' The disconnector is sized for the highest voltage and current. That means
                 ' open-circuit voltage at minimum temperature times modules per string, and
                 ' short-circuit current at maximum temperature times strings per input.
-                artikelFreischalter = DirectCast(sucheFreischalter(Math.Round(p_anzPVModuleProString * Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False)), _
+                artikelFreischalter = DirectCast(ModPVscout.getDCFreischalterAusDB(Math.Round(p_anzPVModuleProString * Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False)), _
                                                                    Math.Round(anzStraengeProAnschluss * Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False)), _
                                                                    anzStraengeProAnschluss, False, False), Global.PVscout.Artikel.Freischalter)
             End If
@@ -53,7 +53,7 @@ Partial Public Class Verschaltung
             If artikelFreischalter Is Nothing Then
                 ' A combiner is only searched when no disconnector was found, so a disconnector
                 ' takes precedence.
-                artikelModulverteiler = DirectCast(sucheModulverteiler(anzStraengeProAnschluss, False, Me.Modul, 1), Artikel.Modulverteiler)
+                artikelModulverteiler = DirectCast(ModPVscout.getModulverteilerAusDB(anzStraengeProAnschluss, False, Me.Modul, 1), Artikel.Modulverteiler)
             End If
 
             ' Voltage checks use open-circuit voltage at minimum temperature times modules per
@@ -92,7 +92,7 @@ Partial Public Class Verschaltung
 
                 'Freischalter anschliessen?
                 Dim zusatzFreischalter As Global.PVscout.Artikel.Freischalter
-                zusatzFreischalter = DirectCast(sucheFreischalter(Math.Round(Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString), _
+                zusatzFreischalter = DirectCast(ModPVscout.getDCFreischalterAusDB(Math.Round(Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString), _
                                                                   Math.Round(Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * anzStraengeProAnschluss), _
                                                                   1, False, False), Global.PVscout.Artikel.Freischalter)
 
@@ -168,7 +168,7 @@ Partial Public Class Verschaltung
             'Anzahl der Stränge je Modulverteiler
             Dim anzStraengeProMV As Integer = CInt(Math.Ceiling(CDec(Math.Ceiling(p_anzStraengeAufAlleModulverteiler / 2)) / anzMV))
 
-            modulverteilerYST = DirectCast(sucheModulverteiler(anzStraengeProMV, False, Me.Modul, 2), Artikel.Modulverteiler)
+            modulverteilerYST = DirectCast(ModPVscout.getModulverteilerAusDB(anzStraengeProMV, False, Me.Modul, 2), Artikel.Modulverteiler)
 
             ' Two combiners feed one input through the Y-connector, so current limits are checked
             ' against twice the strings per combiner.
@@ -214,8 +214,8 @@ Partial Public Class Verschaltung
                     anzStraengeYST = CInt(anzStraengeYST / 2)
 
                     'YST anschliessen
-                    Me.YStecker = New Stufe.YStecker(DirectCast(sucheVerbindung(Me.Modul.Steckverbinder, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), _
-                                                     DirectCast(sucheVerbindung(Me.Modul.Steckverbinder, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), _
+                    Me.YStecker = New Stufe.YStecker(DirectCast(ModPVscout.getVerbindungAusDB(Me.Modul.TypDCAnschluss, Typ.Stecker.ABZWEIGSTECKER), Artikel.Verbindung), _
+                                                     DirectCast(ModPVscout.getVerbindungAusDB(Me.Modul.TypDCAnschluss, Typ.Stecker.ABZWEIGBUCHSE), Artikel.Verbindung), _
                                                      anzStraengeYST)
 
                     If Me.YStecker IsNot Nothing Then
