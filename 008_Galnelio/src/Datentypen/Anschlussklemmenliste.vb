@@ -475,6 +475,13 @@ Namespace Datentypen
         ''' <summary>
         ''' The slots as an array (an empty one without an array, so GetLength works).
         ''' </summary>
+        ''' <summary>Die Stränge aller Klemmen (wie der DC-Plan sie zählt).</summary>
+        Public ReadOnly Property AnzahlStraengeGesamt() As Integer
+            Get
+                Return getAnzahlStraenge()
+            End Get
+        End Property
+
         ''' <summary>Die Strangzuordnung: die Anschlussklemmen mit ihren Strängen und Modulen je Strang.</summary>
         Public Function getStrangZuordnungAlsArray() As Anschlussklemme()
             Return ToArray()
