@@ -22,6 +22,13 @@ Namespace Galnelio.Auslegung.Stufe
             If Anzahl > 0 Then Return Anzahl
             Return ModuleProString
         End Function
+
+        ''' <summary>Der Optimierer-Artikel als Typ der Stufe (die Alternativenliste zeigt ihn).</summary>
+        Public ReadOnly Property Typ As Galnelio.Artikel.DCOptimizer
+            Get
+                Return Optimierer
+            End Get
+        End Property
     End Class
 
 End Namespace

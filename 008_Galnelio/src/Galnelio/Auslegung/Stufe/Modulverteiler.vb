@@ -35,6 +35,17 @@ Namespace Galnelio.Auslegung.Stufe
                 Return Modulverteiler
             End Get
         End Property
+
+        ''' <summary>Artikel und Anzahl unter den Namen der Speicher-Ergebnisseite.</summary>
+        Public ReadOnly Property PvKomponente As Galnelio.Artikel.Modulverteiler
+            Get
+                Return Modulverteiler
+            End Get
+        End Property
+
+        Public Function getCount() As Integer
+            Return Count
+        End Function
     End Class
 
 End Namespace

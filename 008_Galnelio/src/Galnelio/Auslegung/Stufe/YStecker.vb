@@ -28,6 +28,13 @@ Namespace Galnelio.Auslegung.Stufe
                 Return YSteckerStecker
             End Get
         End Property
+
+        ''' <summary>Der Stecker des Y-Steckers, wie der Ausdruck ihn als Anschluss liest.</summary>
+        Public ReadOnly Property Anschluss As Galnelio.Artikel.Verbindung
+            Get
+                Return YSteckerStecker
+            End Get
+        End Property
     End Class
 
 End Namespace
