@@ -433,6 +433,15 @@ Namespace Galnelio.Auslegung
             Return klemmen(0).InterneVerschaltungsIndex
         End Function
 
+        ''' <summary>Die Module an den Klemmen der internen Verschaltung (Dachfläche) p_Index.</summary>
+        Public Function getAnzahlModuleAnInternerVerschaltung(ByVal p_Index As Integer) As Integer
+            Dim summe As Integer = 0
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In getKlemmenAnInternerVerschaltung(p_Index)
+                summe += klemme.AnzStrings * klemme.AnzModuleProString
+            Next
+            Return summe
+        End Function
+
         Public Function getNeigungAnInternerVerschaltung(ByVal p_Index As Integer) As Double
             Dim klemmen As List(Of Galnelio.Auslegung.Anschlussklemme.Data) = getKlemmenAnInternerVerschaltung(p_Index)
             If klemmen.Count = 0 Then Return 0

@@ -128,6 +128,70 @@ Namespace Galnelio.Auslegung.Kombination
         Public Property EingespeisstNetzOhnePVSpeicher_kWh As Double
         Public Property BezogenNetzOhnePVSpeicher_kWh As Double
 
+        ' Summen unter den Namen der Projektprüfung, der Nachverschaltung und der Speicherseiten.
+        Public ReadOnly Property AnzahlModule(ByVal p_gruppiert As Boolean) As Integer
+            Get
+                Return getAnzahlPVModule(p_gruppiert)
+            End Get
+        End Property
+
+        Public Function getModulAnzahl(ByVal p_gruppiert As Boolean) As Integer
+            Return getAnzahlPVModule(p_gruppiert)
+        End Function
+
+        Public ReadOnly Property Leistung_W(ByVal p_gruppiert As Boolean) As Double
+            Get
+                Return getGesamtPVLeistung_W(p_gruppiert)
+            End Get
+        End Property
+
+        ''' <summary>Die Nennleistung der Anlage: die AC-Nennleistungen der Wechselrichter in W.</summary>
+        Public ReadOnly Property Pnenn(ByVal p_gruppiert As Boolean) As Double
+            Get
+                Return getGesamtACNennLeistung_W(p_gruppiert)
+            End Get
+        End Property
+
+        Public Function getAnzahlWR() As Integer
+            Return getAnzahlWechselrichter()
+        End Function
+
+        Public ReadOnly Property AnzahlVerschalteterWechselrichter As Integer
+            Get
+                Return getAnzahlWechselrichter()
+            End Get
+        End Property
+
+        Public Function getAutarkiequote() As Double
+            Return Autarkiequote
+        End Function
+
+        Public Function getAutarkieGrad() As Double
+            Return Autarkiequote
+        End Function
+
+        Public Function getEigenverbrauchsquote() As Double
+            Return Eigenverbrauchsanteil
+        End Function
+
+        ''' <summary>Die Auslastung der Wechselrichter: das Leistungsverhältnis als Anteil (1 für 100 %).</summary>
+        Public Function getAuslastung() As Double
+            Return getLeistungsverhaeltnis_prozent(False, False) / 100.0
+        End Function
+
+        ''' <summary>
+        ''' Die Module auf der Dachfläche (interne Verschaltung) p_Index über alle Verschaltungen, jede so
+        ''' oft, wie sie verbaut wird.
+        ''' </summary>
+        Public Function getAnzahlPVModuleAnInternerVerschaltung(ByVal p_Index As Integer) As Integer
+            Dim summe As Integer = 0
+            For i As Integer = 0 To m_listVerschaltungen.Count - 1
+                If m_listVerschaltungen(i) Is Nothing Then Continue For
+                summe += getGewicht(i, True) * m_listVerschaltungen(i).getAnzahlModuleAnInternerVerschaltung(p_Index)
+            Next
+            Return summe
+        End Function
+
     End Class
 
 End Namespace
