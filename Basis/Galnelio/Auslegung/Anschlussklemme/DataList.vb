@@ -63,6 +63,16 @@ Namespace Galnelio.Auslegung.Anschlussklemme
             Next
             Return summe
         End Function
+
+        ''' <summary>Die meisten Module je Strang an einer Klemme (die längsten Stränge des Generators).</summary>
+        Public Function getMaxAnzahlModuleProString() As Integer
+            Dim maximum As Integer = 0
+            If ArrAnschlussklemmen Is Nothing Then Return maximum
+            For Each klemme As Data In ArrAnschlussklemmen
+                If klemme IsNot Nothing AndAlso klemme.AnzStrings > 0 Then maximum = Math.Max(maximum, klemme.AnzModuleProString)
+            Next
+            Return maximum
+        End Function
     End Class
 
 End Namespace

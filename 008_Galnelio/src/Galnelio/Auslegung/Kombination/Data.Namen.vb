@@ -192,6 +192,11 @@ Namespace Galnelio.Auslegung.Kombination
             Return summe
         End Function
 
+        ''' <summary>Die Module aller Verschaltungen unter dem Namen der Alternativenseite.</summary>
+        Public Function getAnzahlModule(ByVal p_gruppiert As Boolean) As Integer
+            Return getAnzahlPVModule(p_gruppiert)
+        End Function
+
     End Class
 
 End Namespace
