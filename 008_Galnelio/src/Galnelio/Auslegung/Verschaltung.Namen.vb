@@ -493,6 +493,19 @@ Namespace Galnelio.Auslegung
         ''' <summary>Die Auslegungszeile zeichnet bei gesetztem Wert die Variante mit Y-Stecker (doPaintVerschaltung).</summary>
         Public Property NurWechselrichter As Boolean
 
+        ''' <summary>
+        ''' Die Verschaltung als Text einer Listenzeile: je MPP-Tracker seine Stränge mal Module je
+        ''' Strang, durch " / " getrennt (2 Stränge zu 10 und 1 zu 8 Modulen: "2x10 / 1x8").
+        ''' </summary>
+        Public Function getLVText() As String
+            Dim teile As New List(Of String)
+            If Wechselrichter Is Nothing Then Return String.Empty
+            For mppt As Integer = 0 To Wechselrichter.AnzahlMppTracker - 1
+                teile.Add(getStringsAmMPPT(mppt) & "x" & getModuleProStringAmMPPT(mppt))
+            Next
+            Return String.Join(" / ", teile)
+        End Function
+
 #Region "Strecken zwischen den Stationen"
         ''' <summary>
         ''' Die Strecken der Verkabelung von der Station p_Von (zum Wechselrichter hin) zur Station p_Nach,
