@@ -39,7 +39,7 @@ Public Class FrmDCFreischalterInfo
         Me.labStranganzahl.Value = verschaltung.DCFreischalterStufe.Freischalter.StranganzahlMax_Eingang
 
         ' If no type matches, TextKeyValue keeps its designer value of Nothing.
-        For Each anschlusstyp As Typ.Base In Anschluss.getAnschlusstypen
+        For Each anschlusstyp As Typ.Base In Anschluss.getItems()
             If Typ.Base.Equals(anschlusstyp, verschaltung.DCFreischalterStufe.Freischalter.DCAnschluss) Then
                 Me.labDCAnschlussTyp.TextKeyValue = anschlusstyp.ToString
                 Exit For
