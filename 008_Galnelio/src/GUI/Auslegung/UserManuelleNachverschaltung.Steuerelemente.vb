@@ -98,5 +98,10 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ''' <summary>Die Kultur der Oberfläche, in der Teil 8 die Zahlen der Zusammenfassung formatiert.</summary>
+    Private Function getCurrentCulture() As Globalization.CultureInfo
+        Return Globalization.CultureInfo.CurrentCulture
+    End Function
+
 End Class
 End Namespace
