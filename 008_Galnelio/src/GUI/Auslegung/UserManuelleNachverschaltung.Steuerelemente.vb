@@ -103,5 +103,15 @@ Partial Public Class UserManuelleNachverschaltung
         Return Globalization.CultureInfo.CurrentCulture
     End Function
 
+    ''' <summary>
+    ''' Das Feld des LV-Status (getLVStatus: das Leistungsverhältnis der Verschaltung gegen die Grenzen
+    ''' der Auslegung), das der Designer als lblLeistungsverhaeltnisVerschaltung anlegt.
+    ''' </summary>
+    Private ReadOnly Property AdressLabelLVSpannung As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblLeistungsverhaeltnisVerschaltung
+        End Get
+    End Property
+
 End Class
 End Namespace
