@@ -113,5 +113,19 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ''' <summary>
+    ''' Färbt das Wertfeld nach dem Ergebnis der Grenzprüfung: eingehalten (beide Angaben True) in der
+    ''' Grundfarbe, auf die Teil 7 die Felder zurücksetzt (SystemColors.Window), sonst in der Farbe, mit
+    ''' der die Seite eine verletzte Grenze markiert (Gelb, wie bei Umpp,min).
+    ''' </summary>
+    Private Sub SetzeStatus(ByVal p_Feld As Galnelio.Controls.LabelDescriptionValueUnitLanguage, ByVal p_Status As Boolean, ByVal p_Status2 As Boolean)
+        If p_Feld Is Nothing Then Return
+        If p_Status AndAlso p_Status2 Then
+            p_Feld.TextFeld.BackColor = SystemColors.Window
+        Else
+            p_Feld.TextFeld.BackColor = Color.Yellow
+        End If
+    End Sub
+
 End Class
 End Namespace
