@@ -45,4 +45,35 @@ Public Class AuslegungVerschaltungTest
         Assert.Equal(100.0, v.getProzentualeBegrenzungDerAcLeistungBezogenAufDcLeistung(1.0))
     End Sub
 
+    ''' <summary>
+    ''' Der DC-Plan zeichnet den Wechselrichter mit seinen Eingängen: drei Klemmen, davon zwei belegt
+    ''' (2 Stränge zu 10 Modulen, 1 Strang zu 8), eine leer; die erste belegte gibt 10 Module je Strang.
+    ''' Die Dachflächen (interne Verschaltung 0 und 1) zählen 20 und 8 Module; je Tracker 2 und 1 Strang.
+    ''' </summary>
+    <Fact>
+    Public Sub Wechselrichterstufe_mit_belegten_Eingaengen_und_Dachflaechen()
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.ListMPPTracker.Add(New MPPTracker(2, 12D, 6000D, 15D, 200D, 500D, 0D, 0D, Nothing))
+        wr.ListMPPTracker.Add(New MPPTracker(2, 12D, 6000D, 15D, 200D, 500D, 0D, 0D, Nothing))
+        Dim v As New Verschaltung()
+        v.setWechselrichter(wr)
+        Dim klemmen As New Anschlussklemme.DataList()
+        klemmen.ArrAnschlussklemmen = {
+            New Anschlussklemme.Data With {.MPPT = 0, .AnzStrings = 2, .AnzModuleProString = 10, .InterneVerschaltungsIndex = 0},
+            New Anschlussklemme.Data With {.MPPT = 1, .AnzStrings = 1, .AnzModuleProString = 8, .InterneVerschaltungsIndex = 1},
+            New Anschlussklemme.Data With {.MPPT = 1, .AnzStrings = 0, .AnzModuleProString = 0, .InterneVerschaltungsIndex = 1}}
+        v.Anschlussklemmenliste = klemmen
+
+        Assert.Equal(2, v.WR.AnzahlBelegteEingaenge)
+        Assert.Equal(10, v.WR.AnzahlModuleProStrang)
+        Assert.Equal(2, v.getPVGenerator().getAnzahlEingaenge())
+        Assert.Equal(1, v.getPVGenerator().getStringanzahl(1))
+        Assert.Equal(20, v.getAnzahlModuleAnInternerVerschaltung(0))
+        Assert.Equal(8, v.getAnzahlModuleAnInternerVerschaltung(1))
+        Assert.Equal(2, v.getAnzahlUnterschiedlicherInternerVerschaltungen())
+        Assert.Equal(New Integer() {2, 1}, v.getAnzahlStränge().ToArray())
+        Assert.Equal("2x10 / 1x8", v.getLVText())
+        Assert.Null(New Verschaltung().WR)
+    End Sub
+
 End Class
