@@ -167,7 +167,7 @@ Partial Public Class Verschaltung
                 If Me.m_arrAnschlussklemmen.Count >= intZaehlerAnschlussklemmen + 1 Then
                     If Not Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen) Is Nothing Then
                         ' Korrigiere Anschlussklemme des Wechselrichters
-                        CType(Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen), [Interface].Strangverschaltung.Anschlussklemme).IndexMPPT = intMPPT
+                        CType(Me.m_arrAnschlussklemmen(intZaehlerAnschlussklemmen), Global.Datentypen.Anschlussklemme).Mppt = intMPPT
                     End If
                 End If
 
