@@ -200,7 +200,7 @@ Namespace Galnelio
                 Next iAnzStrings
 
             Catch ex As Exception
-                MessageBox.Show("" & Trim(Me.Wechselrichter.Bezeichnung) & "" & Trim(Me.Modul.Bezeichnung))
+                MessageBox.Show("" & Trim(Me.Wechselrichter.Bezeichnung) & "" & Trim(Me.Modul.Bezeichnung.ToString))
             End Try
 
         End Sub
