@@ -156,4 +156,23 @@ Public Class KombinationDataTest
         Assert.Equal(0.0, ohneDC.getLeistungsverhaeltnis_prozent(False, True, -1))
     End Sub
 
+    ''' <summary>
+    ''' add_check_Kombination hängt eine Kombination nur an, wenn keine gleiche in der Liste steht:
+    ''' die zweite gleiche gibt die Stelle der ersten (0) zurück, eine andere wird die Stelle 1.
+    ''' </summary>
+    <Fact>
+    Public Sub GleicheKombinationWirdNichtZweimalAufgenommen()
+        Dim a As New Kombination.Data()
+        a.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+        Dim b As Kombination.Data = a.Copy()
+        Dim c As New Kombination.Data()
+        c.addVerschaltung(verschaltung(wr("WR-B", 3000D, 1), 1, 8), 1)
+
+        Dim liste As New Kombination.DataList()
+        Assert.Equal(0, liste.add_check_Kombination(a, False))
+        Assert.Equal(0, liste.add_check_Kombination(b, False))
+        Assert.Equal(1, liste.add_check_Kombination(c, False))
+        Assert.Equal(2, liste.Count)
+    End Sub
+
 End Class

@@ -56,6 +56,21 @@ Namespace Galnelio.Auslegung.Kombination
             Return addKombination(p_Kombination)
         End Function
 
+        ''' <summary>Hängt die Kombination an (wie AddKombination; p_Manuell markiert sie als manuell bearbeitet).</summary>
+        Public Function addItem(ByVal p_Kombination As Data, ByVal p_Manuell As Boolean) As Integer
+            Return AddKombination(p_Kombination, p_Manuell)
+        End Function
+
+        ''' <summary>
+        ''' Hängt die Kombination nur an, wenn die Liste noch keine gleiche hält (Data.Equals: dieselben
+        ''' Verschaltungen in derselben Anzahl); gibt ihre Stelle zurück, bei einer gleichen deren Stelle.
+        ''' </summary>
+        Public Function add_check_Kombination(ByVal p_Kombination As Data, ByVal p_Manuell As Boolean) As Integer
+            Dim index As Integer = m_listKombinationen.FindIndex(Function(k) k IsNot Nothing AndAlso k.Equals(p_Kombination))
+            If index >= 0 Then Return index
+            Return AddKombination(p_Kombination, p_Manuell)
+        End Function
+
         ''' <summary>Die Liste hält danach nur noch diese Kombination.</summary>
         Public Sub Replace(ByVal p_Kombination As Data)
             m_listKombinationen.Clear()
