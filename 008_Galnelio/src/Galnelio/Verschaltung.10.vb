@@ -298,7 +298,7 @@ Partial Public Class Verschaltung
                 Faktor = Decimal.One
             End If
 
-            If Global.ModPVscout.g_projekt.Einspeisemanagement OrElse Me.getAbriegelungFaktor() < 1 Then
+            If Global.ModPVscout.g_projekt.Einspeisemanagement.Aktiv OrElse Me.getAbriegelungFaktor() < 1 Then
 
                 PacMax = Me.Wechselrichter.PdcNenn_W * Faktor
 

@@ -72,8 +72,8 @@ Partial Public Class UserAuslegungItem
 
         ' The count is drawn only with a box and a non-empty list.
         If m_Verschaltung IsNot Nothing AndAlso p_ZeichneStufe Then
-            If m_Verschaltung.Wechselrichter IsNot Nothing AndAlso m_Verschaltung.Wechselrichter.Count > 0 Then
-                g.DrawString(m_Verschaltung.Wechselrichter.Count & "x", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, bm_w, bm_h), m_strF)
+            If m_Verschaltung.Wechselrichter IsNot Nothing AndAlso m_Verschaltung.Wechselrichteranzahl > 0 Then
+                g.DrawString(m_Verschaltung.Wechselrichteranzahl & "x", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, bm_w, bm_h), m_strF)
             End If
         End If
         PictureBoxStufe1.Image = bmp
