@@ -98,5 +98,34 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ''' <summary>Die Kultur der Oberfläche, in der Teil 8 die Zahlen der Zusammenfassung formatiert.</summary>
+    Private Function getCurrentCulture() As Globalization.CultureInfo
+        Return Globalization.CultureInfo.CurrentCulture
+    End Function
+
+    ''' <summary>
+    ''' Das Feld des LV-Status (getLVStatus: das Leistungsverhältnis der Verschaltung gegen die Grenzen
+    ''' der Auslegung), das der Designer als lblLeistungsverhaeltnisVerschaltung anlegt.
+    ''' </summary>
+    Private ReadOnly Property AdressLabelLVSpannung As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblLeistungsverhaeltnisVerschaltung
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Färbt das Wertfeld nach dem Ergebnis der Grenzprüfung: eingehalten (beide Angaben True) in der
+    ''' Grundfarbe, auf die Teil 7 die Felder zurücksetzt (SystemColors.Window), sonst in der Farbe, mit
+    ''' der die Seite eine verletzte Grenze markiert (Gelb, wie bei Umpp,min).
+    ''' </summary>
+    Private Sub SetzeStatus(ByVal p_Feld As Galnelio.Controls.LabelDescriptionValueUnitLanguage, ByVal p_Status As Boolean, ByVal p_Status2 As Boolean)
+        If p_Feld Is Nothing Then Return
+        If p_Status AndAlso p_Status2 Then
+            p_Feld.TextFeld.BackColor = SystemColors.Window
+        Else
+            p_Feld.TextFeld.BackColor = Color.Yellow
+        End If
+    End Sub
+
 End Class
 End Namespace

@@ -24,11 +24,39 @@ Partial Public Class UserVerkabelungitem
     Friend WithEvents picKabelMV1toYStecker As New Galnelio.Controls.PictureBox With {.Name = "picKabelMV1toYStecker", .Visible = False}
     Friend WithEvents picDCtoMV1Kabel As New Galnelio.Controls.PictureBox With {.Name = "picDCtoMV1Kabel", .Visible = False}
     Friend WithEvents PictureBox3 As New Galnelio.Controls.PictureBox With {.Name = "PictureBox3", .Visible = False}
+    Friend WithEvents openVerkabelungDCTrennschalterbisMV1 As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungDCTrennschalterbisMV1", .Visible = False}
+    Friend WithEvents openVerkabelungMV1bisYStecker As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungMV1bisYStecker", .Visible = False}
+    Friend WithEvents openInverkabelungMV1zuYStecker As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuYStecker", .Visible = False}
+    Friend WithEvents openInverkabelungMV1zuMV1 As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuMV1", .Visible = False}
     Friend WithEvents labKabelInfo As New System.Windows.Forms.Label With {.Name = "labKabelInfo", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp1 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp1", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp2 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp2", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp3 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp3", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp4 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp4", .Visible = False, .AutoSize = True}
+
+    ''' <summary>
+    ''' Setzt einen neuen Tooltip mit p_Text auf das Steuerelement der Zeile namens p_Name (wie
+    ''' setToolTip ihn einstellt) und gibt ihn zurück, damit die Zeile ihn später entfernen kann.
+    ''' Ohne ein Steuerelement dieses Namens bleibt der Tooltip leer.
+    ''' </summary>
+    Private Function addToolTipp(ByVal p_Name As String, ByVal p_Text As String) As ToolTip
+        Dim tt As New ToolTip
+        Dim treffer As Control() = Me.Controls.Find(p_Name, True)
+        If treffer.Length > 0 Then setToolTip(tt, treffer(0), p_Text)
+        Return tt
+    End Function
+
+    ''' <summary>Der Tooltiptext der Strecke ab der Station p_StartId (gettooltiptext).</summary>
+    Private Function getToolTip(ByVal p_StartId As Galnelio.Typ.PerepherieIndex) As String
+        Return gettooltiptext(p_StartId)
+    End Function
+
+    ''' <summary>True, wenn der Mauszeiger innerhalb des Steuerelements p_Sender steht.</summary>
+    Private Function mouseIsInside(ByVal p_Sender As Object) As Boolean
+        Dim steuerelement As Control = TryCast(p_Sender, Control)
+        If steuerelement Is Nothing Then Return False
+        Return steuerelement.RectangleToScreen(steuerelement.ClientRectangle).Contains(Cursor.Position)
+    End Function
 
 End Class
 End Namespace

@@ -433,6 +433,15 @@ Namespace Galnelio.Auslegung
             Return klemmen(0).InterneVerschaltungsIndex
         End Function
 
+        ''' <summary>Die Module an den Klemmen der internen Verschaltung (Dachfläche) p_Index.</summary>
+        Public Function getAnzahlModuleAnInternerVerschaltung(ByVal p_Index As Integer) As Integer
+            Dim summe As Integer = 0
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In getKlemmenAnInternerVerschaltung(p_Index)
+                summe += klemme.AnzStrings * klemme.AnzModuleProString
+            Next
+            Return summe
+        End Function
+
         Public Function getNeigungAnInternerVerschaltung(ByVal p_Index As Integer) As Double
             Dim klemmen As List(Of Galnelio.Auslegung.Anschlussklemme.Data) = getKlemmenAnInternerVerschaltung(p_Index)
             If klemmen.Count = 0 Then Return 0
@@ -483,6 +492,62 @@ Namespace Galnelio.Auslegung
 
         ''' <summary>Die Auslegungszeile zeichnet bei gesetztem Wert die Variante mit Y-Stecker (doPaintVerschaltung).</summary>
         Public Property NurWechselrichter As Boolean
+
+        ''' <summary>
+        ''' Die Verschaltung als Text einer Listenzeile: je MPP-Tracker seine Stränge mal Module je
+        ''' Strang, durch " / " getrennt (2 Stränge zu 10 und 1 zu 8 Modulen: "2x10 / 1x8").
+        ''' </summary>
+        Public Function getLVText() As String
+            Dim teile As New List(Of String)
+            If Wechselrichter Is Nothing Then Return String.Empty
+            For mppt As Integer = 0 To Wechselrichter.AnzahlMppTracker - 1
+                teile.Add(getStringsAmMPPT(mppt) & "x" & getModuleProStringAmMPPT(mppt))
+            Next
+            Return String.Join(" / ", teile)
+        End Function
+
+#Region "Strecken zwischen den Stationen"
+        ''' <summary>
+        ''' Die Strecken der Verkabelung von der Station p_Von (zum Wechselrichter hin) zur Station p_Nach,
+        ''' als Datensätze der Auslegung; Nothing, wenn die Verkabelung keine solche Streckenliste hat.
+        ''' </summary>
+        Private Function getStrecken(ByVal p_Von As Galnelio.Typ.PerepherieIndex, ByVal p_Nach As Galnelio.Typ.PerepherieIndex) As List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+            If Verkabelung Is Nothing OrElse Verkabelung.KabelStreckeListeArr Is Nothing Then Return Nothing
+            For Each liste As Galnelio.Auslegung.Verkabelung.StreckeList In Verkabelung.KabelStreckeListeArr.StreckeListen
+                If liste Is Nothing OrElse liste.StartIndex <> p_Von.getWert() OrElse liste.EndIndex <> p_Nach.getWert() Then Continue For
+                Dim result As New List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+                For Each strecke As Galnelio.Interface.Elektrik.IStrecke In liste.Strecken
+                    result.Add(If(strecke Is Nothing, Nothing, strecke.KonvertiereZuIStrecke()))
+                Next
+                Return result
+            Next
+            Return Nothing
+        End Function
+
+        Private Function getErsteStrecke(ByVal p_Von As Galnelio.Typ.PerepherieIndex, ByVal p_Nach As Galnelio.Typ.PerepherieIndex) As Galnelio.Auslegung.Verkabelung.Strecke
+            Dim strecken As List(Of Galnelio.Auslegung.Verkabelung.Strecke) = getStrecken(p_Von, p_Nach)
+            If strecken Is Nothing OrElse strecken.Count = 0 Then Return Nothing
+            Return strecken(0)
+        End Function
+
+        ''' <summary>Die Strecken vom ersten Modulverteiler zu den Modulen.</summary>
+        Public Function getMV1ToPV() As List(Of Galnelio.Auslegung.Verkabelung.Strecke)
+            Return getStrecken(Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.PV)
+        End Function
+
+        ''' <summary>Die Strecke vom Wechselrichter zum ersten Modulverteiler.</summary>
+        Public Function getKWRToMV1() As Galnelio.Auslegung.Verkabelung.Strecke
+            Return getErsteStrecke(Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.MV1)
+        End Function
+
+        ''' <summary>Die Strecke vom ersten zum zweiten Modulverteiler.</summary>
+        Public ReadOnly Property KabelMV1zuMV2 As Galnelio.Auslegung.Verkabelung.Strecke
+            Get
+                Return getErsteStrecke(Galnelio.Typ.PerepherieIndex.MV1, Galnelio.Typ.PerepherieIndex.MV2)
+            End Get
+        End Property
+#End Region
+
     End Class
 
 End Namespace
