@@ -139,6 +139,16 @@ Namespace GUI.Auslegung
             setWRFilterSize()
         End Sub
 
+        ''' <summary>Die Größe der Anlage in kWp, nach der die Stufen der Performance Ratio gewählt werden (wie der cos phi nach der Anlagenleistung).</summary>
+        Private Function GetRatio(ByVal p_Projekt As Projekt) As Double
+            Return p_Projekt.Anlagenleistung_kWp
+        End Function
+
+        ''' <summary>Die Namen der angehakten Hersteller.</summary>
+        Private Function getSelectedHersteller() As List(Of String)
+            Return (From item As ListViewItem In Me.lvHersteller.Items Where item.Checked Select item.Text).ToList()
+        End Function
+
         Private Function getListe() As List(Of PVscout.Artikel.Wechselrichter)
             Return getWechselrichterListe()
         End Function
