@@ -168,7 +168,7 @@ Namespace GUI
                 ' Factors are written only after initialisation, so loading the saved selection
                 ' does not overwrite stored project factors. reload still runs every time.
                 If Me.isInitFinished Then
-                    Select Case CType(Me.comboEinspeiseregelung.SelectedIndex, Einspeiseregelung)
+                    Select Case Me.comboEinspeiseregelung.getENUMValue(Of Einspeiseregelung)()
                         Case Einspeiseregelung.UEBERDIMENSIONIERUNG
                             ' These fixed values replace whatever was entered in the design limits
                             ' dialog.
