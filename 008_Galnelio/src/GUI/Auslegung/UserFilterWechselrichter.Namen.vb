@@ -210,6 +210,16 @@ Namespace GUI.Auslegung
             Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Meldung)
         End Sub
 
+        ''' <summary>Einen Hilfetext im Statusmonitor zeigen.</summary>
+        Private Sub showDHelp(ByVal p_Hilfe As Galnelio.Controls.StatusMonitor.Objekt)
+            setMsg(Me, p_Hilfe)
+        End Sub
+
+        ''' <summary>Nach dem Umschalten einer Zeile die Zahl der für die Auslegung gewählten Wechselrichter neu anzeigen.</summary>
+        Private Sub RefreshInterface()
+            writeAnzahlWRsFuerAuslegung()
+        End Sub
+
         Private Sub Status(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
             setMsg(p_Sender, p_Meldung)
         End Sub
