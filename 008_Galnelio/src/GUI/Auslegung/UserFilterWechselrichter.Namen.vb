@@ -220,6 +220,15 @@ Namespace GUI.Auslegung
             writeAnzahlWRsFuerAuslegung()
         End Sub
 
+        ' Nach dem Füllen der Liste bzw. dem Anwenden des Filters die Zahl der gewählten Wechselrichter anzeigen.
+        Private Sub aktualisiereAnzeige()
+            writeAnzahlWRsFuerAuslegung()
+        End Sub
+
+        Private Sub setzeInfo()
+            writeAnzahlWRsFuerAuslegung()
+        End Sub
+
         Private Sub Status(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
             setMsg(p_Sender, p_Meldung)
         End Sub
