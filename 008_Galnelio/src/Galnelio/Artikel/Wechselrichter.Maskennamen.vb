@@ -7,6 +7,49 @@ Namespace Galnelio.Artikel
     ''' Maske setzt.
     ''' </summary>
     Partial Public Class Wechselrichter
+        Implements Galnelio.Interface.Strangverschaltung.IWechselrichter
+
+        ' Der Wechselrichter, wie die Strangverschaltung der Dachzeichnung (006) und die Verschaltung
+        ' (Galnelio.Verschaltung.15) ihn als Strangverschaltung.IWechselrichter lesen.
+
+        Private ReadOnly Property IStrang_Artikelnummer As String Implements Galnelio.Interface.Strangverschaltung.IWechselrichter.Artikelnummer
+            Get
+                Return Artikelnummer
+            End Get
+        End Property
+
+        Private ReadOnly Property IStrang_Bezeichnung As String Implements Galnelio.Interface.Strangverschaltung.IWechselrichter.Bezeichnung
+            Get
+                Return Bezeichnung
+            End Get
+        End Property
+
+        Private ReadOnly Property IStrang_Hersteller As String Implements Galnelio.Interface.Strangverschaltung.IWechselrichter.Hersteller
+            Get
+                Return Hersteller
+            End Get
+        End Property
+
+        Private ReadOnly Property IStrang_AnzahlAnschlussklemmen As Integer Implements Galnelio.Interface.Strangverschaltung.IWechselrichter.AnzahlAnschlussklemmen
+            Get
+                Return AnzahlAnschlussklemmen
+            End Get
+        End Property
+
+        ''' <summary>Scheinleistung in kVA (die maximale AC-Leistung, ohne sie die Nennleistung).</summary>
+        Public ReadOnly Property Kva As Decimal
+            Get
+                If PacMax_VA > 0 Then Return PacMax_VA / 1000D
+                Return PacNenn_VA / 1000D
+            End Get
+        End Property
+
+        ''' <summary>Speist dreiphasig ein.</summary>
+        Public ReadOnly Property IstDreiphasig As Boolean
+            Get
+                Return AnzahlEinspeisephasen = 3
+            End Get
+        End Property
 
 #Region "Namen vorhandener Werte"
 

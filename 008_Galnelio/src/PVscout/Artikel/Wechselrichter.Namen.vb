@@ -34,6 +34,15 @@ Namespace PVscout.Artikel
             End Get
         End Property
 
+        Public Function isSolarMax() As Boolean
+            Return enthaeltName(Me.Hersteller, "SolarMax")
+        End Function
+
+        ''' <summary>Ein SolarMax der MT-Reihe (die Bezeichnung enthält MT).</summary>
+        Public Function isSolarMaxMT() As Boolean
+            Return isSolarMax() AndAlso enthaeltName(Me.Bezeichnung, "MT")
+        End Function
+
     End Class
 
 End Namespace

@@ -7,6 +7,7 @@ Namespace Galnelio.Interface.Strangverschaltung
         ReadOnly Property Artikelnummer As String
         ReadOnly Property Bezeichnung As String
         ReadOnly Property Hersteller As String
+        ReadOnly Property AnzahlAnschlussklemmen As Integer
     End Interface
 
 End Namespace
