@@ -139,6 +139,16 @@ Namespace GUI.Auslegung
             setWRFilterSize()
         End Sub
 
+        ''' <summary>Die Größe der Anlage in kWp, nach der die Stufen der Performance Ratio gewählt werden (wie der cos phi nach der Anlagenleistung).</summary>
+        Private Function GetRatio(ByVal p_Projekt As Projekt) As Double
+            Return p_Projekt.Anlagenleistung_kWp
+        End Function
+
+        ''' <summary>Die Namen der angehakten Hersteller.</summary>
+        Private Function getSelectedHersteller() As List(Of String)
+            Return (From item As ListViewItem In Me.lvHersteller.Items Where item.Checked Select item.Text).ToList()
+        End Function
+
         Private Function getListe() As List(Of PVscout.Artikel.Wechselrichter)
             Return getWechselrichterListe()
         End Function
@@ -198,6 +208,25 @@ Namespace GUI.Auslegung
 
         Private Sub unsetMsg(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
             Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(p_Sender, p_Meldung)
+        End Sub
+
+        ''' <summary>Einen Hilfetext im Statusmonitor zeigen.</summary>
+        Private Sub showDHelp(ByVal p_Hilfe As Galnelio.Controls.StatusMonitor.Objekt)
+            setMsg(Me, p_Hilfe)
+        End Sub
+
+        ''' <summary>Nach dem Umschalten einer Zeile die Zahl der für die Auslegung gewählten Wechselrichter neu anzeigen.</summary>
+        Private Sub RefreshInterface()
+            writeAnzahlWRsFuerAuslegung()
+        End Sub
+
+        ' Nach dem Füllen der Liste bzw. dem Anwenden des Filters die Zahl der gewählten Wechselrichter anzeigen.
+        Private Sub aktualisiereAnzeige()
+            writeAnzahlWRsFuerAuslegung()
+        End Sub
+
+        Private Sub setzeInfo()
+            writeAnzahlWRsFuerAuslegung()
         End Sub
 
         Private Sub Status(ByVal p_Sender As Object, ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
