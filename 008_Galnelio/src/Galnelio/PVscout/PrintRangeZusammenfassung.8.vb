@@ -127,7 +127,7 @@ Partial Public Class PrintRangeZusammenfassung
         'Hinweis zum Ballast
         If g_projekt.Dach IsNot Nothing AndAlso
            g_projekt.Ballaststeine IsNot Nothing AndAlso
-           g_projekt.Dach.Dachart = "Flachdach" AndAlso
+           g_projekt.Dach.Dachart = Galnelio.Typ.Dachart.FLACHDACH AndAlso
            g_projekt.Ballaststeine(0) IsNot Nothing AndAlso
            g_projekt.MaxAuflast > CDec(g_projekt.Ballaststeine(0).GetGewicht(False) / 1000) Then
             ' Shown only for a flat roof when MaxAuflast is greater than the first ballast stone's
@@ -145,7 +145,7 @@ Partial Public Class PrintRangeZusammenfassung
 
         'Hinweis zur Gebäudehöhe
         If g_projekt.Dach IsNot Nothing AndAlso
-           g_projekt.Dach.Dachart = "Flachdach" AndAlso
+           g_projekt.Dach.Dachart = Galnelio.Typ.Dachart.FLACHDACH AndAlso
            g_projekt.Gebaeude IsNot Nothing AndAlso
            Not g_projekt.Gebaeude.Bodenmontage AndAlso
            hoehe >= 30 Then
