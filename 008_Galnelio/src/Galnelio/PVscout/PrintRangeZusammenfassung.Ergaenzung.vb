@@ -38,5 +38,10 @@ Namespace Galnelio.PVscout
             End Get
         End Property
 
+        ''' <summary>Ob die Zusammenfassung mehr als ein Dach hat (dann trägt jeder Dachabschnitt den Namen des Dachs).</summary>
+        Private Function MehrereDaecher() As Boolean
+            Return m_DDZ IsNot Nothing AndAlso m_DDZ.Count > 1
+        End Function
+
     End Class
 End Namespace
