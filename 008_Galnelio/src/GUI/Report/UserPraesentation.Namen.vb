@@ -122,5 +122,25 @@ Namespace GUI.Report
             Me.aktualisiereSeitenanzahl()
         End Sub
 
+        ''' <summary>
+        ''' Die vier Vorlagen der Auswahl (comboAuswahl) setzen die Mappen-Vorauswahl der Seite, in der
+        ''' Reihenfolge, in der sie stehen: Baustellenmappe, Kundenmappe, PrivaRen, Ixdalin.
+        ''' </summary>
+        Private Sub applyVorlage1()
+            Me.checkBaustellenmappe()
+        End Sub
+
+        Private Sub applyVorlage2()
+            Me.checkKundenmappe()
+        End Sub
+
+        Private Sub applyVorlage3()
+            Me.checkPrivaRen()
+        End Sub
+
+        Private Sub applyVorlage4()
+            Me.checkIxdalin()
+        End Sub
+
     End Class
 End Namespace
