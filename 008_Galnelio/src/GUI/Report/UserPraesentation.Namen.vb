@@ -142,5 +142,10 @@ Namespace GUI.Report
             Me.checkIxdalin()
         End Sub
 
+        ''' <summary>Das Auswahlkästchen der Wirtschaftlichkeit der Präsentation, wie die übrigen Auswahlkästchen (checkBoxen_CheckedChanged).</summary>
+        Private Sub CheckBoxWirtschaftlichkeit_CheckedChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
+            Me.checkBoxen_CheckedChanged(p_sender, p_e)
+        End Sub
+
     End Class
 End Namespace
