@@ -43,5 +43,10 @@ Namespace Galnelio.PVscout
             Return m_DDZ IsNot Nothing AndAlso m_DDZ.Count > 1
         End Function
 
+        ''' <summary>Der Blitzschutz steht in den Projektdaten (einer für das Projekt), nicht je Dach: ModStyleVerwaltung.BlitzschutzProjektdatenAktiv.</summary>
+        Private Function BlitzschutzFuerProjekt() As Boolean
+            Return ModStyleVerwaltung.BlitzschutzProjektdatenAktiv()
+        End Function
+
     End Class
 End Namespace
