@@ -48,5 +48,10 @@ Namespace Galnelio.PVscout
             Return ModStyleVerwaltung.BlitzschutzProjektdatenAktiv()
         End Function
 
+        ''' <summary>Die Namen der Dächer werden gedruckt, wenn es mehr als ein Dach gibt, wie MehrereDaecher.</summary>
+        Private Function DachnamenDrucken() As Boolean
+            Return Me.MehrereDaecher()
+        End Function
+
     End Class
 End Namespace
