@@ -44,6 +44,16 @@ Partial Public Class PrintRangeDachzeichnung
         End Get
     End Property
 
+    ''' <summary>Der Stift der Rahmen um Legende und Maßkasten: dünn schwarz, wie der Rahmen des Schaltbilds der Auslegung.</summary>
+    Private Function getRahmenstift() As Pen
+        Return New Pen(Color.Black, 0.1F)
+    End Function
+
+    ''' <summary>Der Stift des Rahmens um den Freitext, wie getRahmenstift.</summary>
+    Private Function getFreitextRahmenstift() As Pen
+        Return Me.getRahmenstift()
+    End Function
+
     ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
     Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
         Dim winkel As Double = p_winkel Mod 360
