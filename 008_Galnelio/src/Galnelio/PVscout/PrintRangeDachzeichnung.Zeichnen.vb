@@ -54,6 +54,13 @@ Partial Public Class PrintRangeDachzeichnung
         Return Me.getRahmenstift()
     End Function
 
+    ''' <summary>Die Pfade von Modulfeldern oder Dachobjekten in der Skizze, wie drucke_Dachzeichnung_Items.</summary>
+    Private Sub drucke_Dachzeichnung_Pfade(ByVal p_startPT As PointF, ByVal p_arrDachpunkte() As PointF, ByVal p_arrItempunkte() As Drawing2D.GraphicsPath,
+                                           ByVal p_SolidBrushItemFill As Brush, ByVal p_PenItemBorder As Pen, ByVal p_faktor As Single,
+                                           ByVal p_checkSchnittmenge As Boolean, ByVal p_Bemassung As Boolean, ByVal p_BemassungsArt As BemassungsArtenDachzeichnung)
+        Me.drucke_Dachzeichnung_Items(p_startPT, p_arrDachpunkte, p_arrItempunkte, p_SolidBrushItemFill, p_PenItemBorder, p_faktor, p_checkSchnittmenge, p_Bemassung, p_BemassungsArt)
+    End Sub
+
     ''' <summary>Ein Winkel in Grad auf den Bereich 0 bis unter 360 gebracht (-90 wird 270, 450 wird 90).</summary>
     Private Function normalisiereWinkel(ByVal p_winkel As Double) As Double
         Dim winkel As Double = p_winkel Mod 360
