@@ -77,7 +77,7 @@ Partial Public Class PrintRangeAuslegung
         p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.Umpp).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
         p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.Impp).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
 
-        If p_verschaltung.Modul.Bezeichnung.IndexOf("") = -1 Then
+        If p_verschaltung.Modul.Bezeichnung.ToString().IndexOf("") = -1 Then
             ' Open-circuit voltage is highest at the lowest temperature. Multiplying by modules
             ' per string gives the string's peak voltage.
             p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), Einstellungen.MinimaleTemperatur), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.getLeerlaufspannung(Einstellungen.MinimaleTemperatur, 1000) * p_verschaltung.Strang.ModulAnzahl).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
