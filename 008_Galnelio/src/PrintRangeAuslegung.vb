@@ -157,7 +157,7 @@ Partial Public Class PrintRangeAuslegung
                             If .Strangliste IsNot Nothing Then
                                 For Each uStrang As Galnelio.Auslegung.Verkabelung.StreckeList In .Strangliste.ToArray()
 
-                                    For Each verkabeleStrecke As KabelStrecke In uStrang.m_arrVerkableungStreckeListe
+                                    For Each verkabeleStrecke As KabelStrecke In uStrang.Strecken
                                         ' Only routes not yet in the scratch list add lines: 1
                                         ' line, or 2 when the route needs two rows.
                                         If Not istKabelStreckeBereitsVorhanden(verkabeleStrecke) Then

@@ -48,14 +48,14 @@ Namespace Galnelio.PVscout
 
                         With CType(.Verkabelung.Strecken, Galnelio.Auslegung.Verkabelung.StreckeListeArray)
 
-                            If .StreckenListen IsNot Nothing Then
+                            If .getkabelstreckenlistenarr() IsNot Nothing Then
 
                                 ' Iteriere über alle Serielen StreckenListen Pro Versorgungseinheit
                                 For Each serielleStrecken As Galnelio.Auslegung.Verkabelung.StreckeList In _
-                                    CType(.StreckenListen, Galnelio.Auslegung.Verkabelung.StreckeList())
+                                    CType(.getkabelstreckenlistenarr(), Galnelio.Auslegung.Verkabelung.StreckeList())
 
                                     ' Iteriere über alle Kabelstrecken pro Verkabelung
-                                    For Each strecke As KabelStrecke In serielleStrecken.m_arrVerkableungStreckeListe
+                                    For Each strecke As KabelStrecke In serielleStrecken.Strecken
 
                                         If Not Me.verkabelungKabelstreckenListContainsKabelStrecke(strecke) Then
 
@@ -81,13 +81,13 @@ Namespace Galnelio.PVscout
                                 m_verkabelungKabelstreckenListePrinting.Clear()
 
                                 For Each serielleStrecken As Galnelio.Auslegung.Verkabelung.StreckeList In _
-                                    CType(.StreckenListen, Galnelio.Auslegung.Verkabelung.StreckeList())
+                                    CType(.getkabelstreckenlistenarr(), Galnelio.Auslegung.Verkabelung.StreckeList())
 
                                     ' zähler starts again at 1 for every serial list. It is passed
                                     ' as the position when a page break ends the call.
                                     zähler = 1
 
-                                    For Each strecke As KabelStrecke In serielleStrecken.m_arrVerkableungStreckeListe
+                                    For Each strecke As KabelStrecke In serielleStrecken.Strecken
 
                                         ' This is the skip phase. Strings already printed on
                                         ' earlier pages are passed over until anzahlStraengeSeite
