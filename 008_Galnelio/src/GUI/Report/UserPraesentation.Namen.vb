@@ -122,5 +122,30 @@ Namespace GUI.Report
             Me.aktualisiereSeitenanzahl()
         End Sub
 
+        ''' <summary>
+        ''' Die vier Vorlagen der Auswahl (comboAuswahl) setzen die Mappen-Vorauswahl der Seite, in der
+        ''' Reihenfolge, in der sie stehen: Baustellenmappe, Kundenmappe, PrivaRen, Ixdalin.
+        ''' </summary>
+        Private Sub applyVorlage1()
+            Me.checkBaustellenmappe()
+        End Sub
+
+        Private Sub applyVorlage2()
+            Me.checkKundenmappe()
+        End Sub
+
+        Private Sub applyVorlage3()
+            Me.checkPrivaRen()
+        End Sub
+
+        Private Sub applyVorlage4()
+            Me.checkIxdalin()
+        End Sub
+
+        ''' <summary>Das Auswahlkästchen der Wirtschaftlichkeit der Präsentation, wie die übrigen Auswahlkästchen (checkBoxen_CheckedChanged).</summary>
+        Private Sub CheckBoxWirtschaftlichkeit_CheckedChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
+            Me.checkBoxen_CheckedChanged(p_sender, p_e)
+        End Sub
+
     End Class
 End Namespace

@@ -38,5 +38,20 @@ Namespace Galnelio.PVscout
             End Get
         End Property
 
+        ''' <summary>Ob die Zusammenfassung mehr als ein Dach hat (dann trägt jeder Dachabschnitt den Namen des Dachs).</summary>
+        Private Function MehrereDaecher() As Boolean
+            Return m_DDZ IsNot Nothing AndAlso m_DDZ.Count > 1
+        End Function
+
+        ''' <summary>Der Blitzschutz steht in den Projektdaten (einer für das Projekt), nicht je Dach: ModStyleVerwaltung.BlitzschutzProjektdatenAktiv.</summary>
+        Private Function BlitzschutzFuerProjekt() As Boolean
+            Return ModStyleVerwaltung.BlitzschutzProjektdatenAktiv()
+        End Function
+
+        ''' <summary>Die Namen der Dächer werden gedruckt, wenn es mehr als ein Dach gibt, wie MehrereDaecher.</summary>
+        Private Function DachnamenDrucken() As Boolean
+            Return Me.MehrereDaecher()
+        End Function
+
     End Class
 End Namespace
