@@ -55,9 +55,9 @@ Partial Public Class EinlegesystemZweilagig
         ausgabeDetails = True
         ' Details are turned off only on a purlin roof, when the check is off or the purlin is not
         ' reinforced. Every other roof type keeps them on.
-        If Me.DatenZeichnung.KragarmPruefungAktiv AndAlso Me.DatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.Pfette.IstVerstaerkt Then
+        If Me.DatenZeichnung.KragarmPruefungAktiv AndAlso Me.DatenZeichnung.DachkonstruktionTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.Pfette.IstVerstaerkt Then
             ausgabeDetails = False
-        ElseIf Me.DatenZeichnung.DachkonstruktionsTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.KragarmPruefungAktiv Then
+        ElseIf Me.DatenZeichnung.DachkonstruktionTyp = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso Not Me.DatenZeichnung.KragarmPruefungAktiv Then
             ausgabeDetails = False
         End If
         PVModulListe = PvModule

@@ -535,14 +535,17 @@ Public Class KlemmsystemZweilagig
                                                        Me.DachKonstruktionen, _
                                                        Me.MaximaleBreite_m, _
                                                        Me.MaximaleHoehe_m, _
+                                                       105 / 100, _
+                                                       0.3D, _
                                                        Me.GeneratorFlaeche_m2, _
+                                                       Me.getHakenProQmTheoretisch(), _
                                                        Me.Gestellsystem.SchienenbreiteZweindimensional_m, _
                                                        Me.Links_m, _
                                                        Me.Oben_m, _
                                                        Me.BreiteDK_cm / 100, _
                                                        Me.Skalierungsfaktor, _
                                                        Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.ModulausrichtungHochkant, _
-                                                       1, 105, 0.3D, 0)
+                                                       1, 0)
 
     End Sub
 #End Region
