@@ -24,7 +24,7 @@ Partial Public Class UserDachZeichnung
             pvModul.Verlaengerung = VerlaengerungsMoeglichkeiten.UNBESTIMMT
 
             ' Upright modules are grouped by Left_m, all others by Top_m.
-            If Dach.Modul.Hochkant Then
+            If Dach.DatenZeichnung.ModulAusrichtungHochkant Then
                 If Not reihen.ContainsKey(pvModul.Left_m) Then
                     reihen.Add(pvModul.Left_m, New List(Of Galnelio.Dachzeichnung.Controls.PVModul))
                 End If
@@ -43,7 +43,7 @@ Partial Public Class UserDachZeichnung
         For Each values In reihen.Values
             ' Upright modules with vertical construction: left and right ends, tested on the
             ' Modultraeger.
-            If Dach.Modul.Hochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
+            If Dach.DatenZeichnung.ModulAusrichtungHochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
                 For Each m1 In values
                     ' Only a module with no neighbour on this side is a row end. The neighbour
                     ' search runs over all modules, not only this row.
@@ -115,7 +115,7 @@ Partial Public Class UserDachZeichnung
                     End If
                 Next
 
-            ElseIf Dach.Modul.Hochkant AndAlso Not DachKonstruktionenAusrichtungVertikal Then
+            ElseIf Dach.DatenZeichnung.ModulAusrichtungHochkant AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 ' Upright modules with horizontal construction: top and bottom ends, tested
                 ' against the upper and lower construction edges on the Grundtraeger.
                 For Each m1 In values
@@ -173,7 +173,7 @@ Partial Public Class UserDachZeichnung
                     End If
                 Next
 
-            ElseIf Not Dach.Modul.Hochkant AndAlso Not DachKonstruktionenAusrichtungVertikal Then
+            ElseIf Not Dach.DatenZeichnung.ModulAusrichtungHochkant AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 ' Landscape modules with horizontal construction: top and bottom ends, tested on
                 ' the Modultraeger.
                 For Each m1 In values
@@ -226,7 +226,7 @@ Partial Public Class UserDachZeichnung
                     End If
                 Next
 
-            ElseIf Not Dach.Modul.Hochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
+            ElseIf Not Dach.DatenZeichnung.ModulAusrichtungHochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
                 ' Landscape modules with vertical construction: left and right ends, tested on the
                 ' Grundtraeger.
                 For Each m1 In values
