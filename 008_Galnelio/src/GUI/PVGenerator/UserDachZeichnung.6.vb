@@ -86,9 +86,9 @@ Partial Public Class UserDachZeichnung
                                             ' width 40 (centre 470) is inside. Both bounds are
                                             ' inclusive, so a rail centred on a shared edge goes
                                             ' to both fields.
-                                            If _tmp.Links_m * 100 <= rail.Position.X + rail.Width / 2 AndAlso _tmp.Links_m * 100 + _tmp.MaximaleBreite_m * 100 >= rail.Position.X + rail.Width / 2 Then
+                                            If _tmp.Links_m * 100 <= rail.positionInCM.X + rail.Width / 2 AndAlso _tmp.Links_m * 100 + _tmp.MaximaleBreite_m * 100 >= rail.positionInCM.X + rail.Width / 2 Then
 
-                                                If _tmp.Oben_m * 100 <= rail.Position.Y + rail.Height / 2 AndAlso _tmp.Oben_m * 100 + (_tmp.Unten_m - _tmp.Oben_m) * 100 >= rail.Position.Y + rail.Height / 2 Then
+                                                If _tmp.Oben_m * 100 <= rail.positionInCM.Y + rail.Height / 2 AndAlso _tmp.Oben_m * 100 + (_tmp.Unten_m - _tmp.Oben_m) * 100 >= rail.positionInCM.Y + rail.Height / 2 Then
 
                                                     ListeRailsInFeld.Add(rail)
 
