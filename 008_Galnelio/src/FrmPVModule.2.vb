@@ -43,7 +43,7 @@ Partial Public Class FrmPVModule
             Next
         Next
 
-        frm = New FrmLaenderFreigabe(Me, LanguageFile.getString(50327), laender, neueFreigabe)
+        frm = New FrmLaenderFreigabe(Me, ModLanguage.getLanguageStringStatic(50327), laender, neueFreigabe)
         frm.ShowDialog()
 
         ' Only an OK result is kept. It always becomes the form-level release, and it also becomes
@@ -76,7 +76,7 @@ Partial Public Class FrmPVModule
                         ' another user's module.
                         m_aktuelzuEditierendesPvModul = pvModule
                         artikelText = neuesModul.ArtikelText
-                        artikelText.Bezeichnung = artikelText.Bezeichnung & "" & LanguageFile.getString(83780) & ""
+                        artikelText.Bezeichnung = artikelText.Bezeichnung & "" & ModLanguage.getLanguageStringStatic(83780) & ""
                         ' m_counter restarts at 1 for each copy, and whatever value it has after
                         ' checkNameExists is appended. Label "A" plus the copy text and 1 gives
                         ' "A<copy text>1".
