@@ -52,10 +52,10 @@ Partial Public Class UserPVSpeicherPraesentation
 
         ' The number of rows comes from the load profile's dates, not from the length of the
         ' generation curve.
-        For l_AnzahlEintraege = 0 To m_Lastgang.Datum.Length - 1 Step 1
+        For l_AnzahlEintraege = 0 To m_Lastgang.Daten.Length - 1 Step 1
 
             If p_TheStep = 1 Then
-                l_LastgangDatum = CDate(m_Lastgang.Datum(l_AnzahlEintraege))
+                l_LastgangDatum = m_Lastgang.Daten(l_AnzahlEintraege).Datum
 
                 'Nur die Werte des gewählten Tages übernehmen.
                 If l_LastgangDatum.ToShortDateString <> Me.dtpLastgangTag.Value.ToShortDateString Then
