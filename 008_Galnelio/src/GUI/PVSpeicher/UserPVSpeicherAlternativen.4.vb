@@ -113,7 +113,7 @@ Partial Public Class UserPVSpeicherAlternativen
                         If modulListe <> String.Empty Then
                             modulListe &= ", "
                         End If
-                        modulListe = modulListe & versch.getModul().getHersteller() & " " & versch.getModul().getTyp()
+                        modulListe = modulListe & versch.getModul().getHersteller() & " " & versch.getModul().Typ
                     Next
                     vListe.Add(modulListe)
 
