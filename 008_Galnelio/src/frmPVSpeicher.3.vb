@@ -128,12 +128,12 @@ Partial Public Class FrmPVSpeicher
                 End If
 
                 ' The first rename uses -1. If that name is also taken, the counter runs 1, 2, …
-                ' until existiertBezeichnung reports a free name. The loop only ends once a unique
+                ' until testeObPVSpeicherSchonVorhandenIst reports a free name. The loop only ends once a unique
                 ' name is found.
-                If existiertBezeichnung(pvSpeicher) Then
+                If testeObPVSpeicherSchonVorhandenIst(pvSpeicher) Then
                     renamePVSpeicherWegenKopieren(pvSpeicher, -1)
                     counter = 1
-                    While existiertBezeichnung(pvSpeicher)
+                    While testeObPVSpeicherSchonVorhandenIst(pvSpeicher)
                         renamePVSpeicherWegenKopieren(pvSpeicher, counter)
                         counter = counter + 1
                     End While
@@ -142,7 +142,7 @@ Partial Public Class FrmPVSpeicher
                 ' The ID is checked only after renaming. A clashing ID is replaced, so an imported
                 ' unit never shares an ID with an existing one.
                 If existiertID(pvSpeicher) Then
-                    pvSpeicher.ID = erzeugeNeueID()
+                    pvSpeicher.ID = Guid.NewGuid()
                 End If
                 m_PVSpeicherListBenutzer.Add(pvSpeicher)
                 ' Each unit is added to the in-memory list and handed to listeners one by one.
