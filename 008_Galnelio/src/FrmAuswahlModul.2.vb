@@ -150,7 +150,7 @@ Partial Public Class FrmAuswahlModul
             DirectCast(Me.Parent, FrmProgrammSetting).SelectionChanged(Me, TryCast(comboModul.SelectedItem, PVModul))
         End Try
         ' Runs only after the parent has been told about the new selection.
-        UpdateGUI()
+        schreibeModuldetails()
     End Sub
 
     Private Sub userFilterPVModul_HoleWerteVonProjekt(sender As Object, aktuellerFilter As PVGenerator.FilterPVModule, p_func As GUI.PVGenerator.UserFilterPVModule.schreibeWerte)
