@@ -179,7 +179,7 @@ Partial Public Class FrmAuswahlModul
         Try
             DirectCast(Me.Parent, FrmMain).UpdateSelectedModule(Me, TryCast(comboModul.SelectedItem, PVModul))
         Catch ex As Exception
-            ModMsgBox.MsgBoxEx(ex.Source & " " & ex.Message)
+            ModMsgBox.MsgBox(ex.Source & " " & ex.Message)
         End Try
     End Sub
 
@@ -234,7 +234,7 @@ Partial Public Class FrmAuswahlModul
 
         Catch ex As Exception
             ' Fehler beim Laden der Einstellungen
-            ModMsgBox.MsgBoxEx("")
+            ModMsgBox.MsgBox("")
         End Try
     End Sub
 
