@@ -77,7 +77,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
 
         Catch ex As Exception
             ' Any failure while filling the combos shows this one warning.
-            WarnBox.show(My.Resources.SharedString.fehlerVersionsArt.lokalisierterText)
+            ModMsgBox.MsgBox(My.Resources.SharedString.fehlerVersionsArt.lokalisierterText, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
