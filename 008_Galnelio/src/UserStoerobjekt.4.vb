@@ -63,4 +63,9 @@ Partial Class UserStoerobjekt
         setzeFocusZurueck(Me.flpDachausschnitt)
     End Sub
 
+    ''' <summary>Gibt dem Bereich unter dem Mauszeiger den Fokus zurück, damit das Mausrad ihn rollt.</summary>
+    Private Sub setzeFocusZurueck(ByVal p_Bereich As System.Windows.Forms.Control)
+        p_Bereich.Focus()
+    End Sub
+
 End Class
