@@ -23,8 +23,8 @@ Partial Public Class FrmPVModule
         Dim anzahl As Integer = -1
         If IsSES Then
             ' m_AbweichungZellen must not be zero or the Decimal division throws. Example: (40 +
-            ' 0.5) / 2 + 1 = 21.25 before MathUtil.ceil.
-            anzahl = MathUtil.ceil((PVmoduleLeerlaufspannungTextbox.getValueAsDecimal(0) + m_Zellspannung) _
+            ' 0.5) / 2 + 1 = 21.25 before Math.Ceiling.
+            anzahl = Math.Ceiling((PVmoduleLeerlaufspannungTextbox.getValueAsDecimal(0) + m_Zellspannung) _
                                 / m_AbweichungZellen + 1)
         End If
         Return anzahl
@@ -33,7 +33,7 @@ Partial Public Class FrmPVModule
     ' Starte die Suche
     Sub StarteSuche(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Die Suche ausführen
-        Dim listPVmodule As List(Of Galnelio.Artikel.Artikel) = SuchBereich.Suche(m_PVModuleListMelvaTo.ConvertAll(AddressOf ModPVscout.ConvertPVModulToArtikel))
+        Dim listPVmodule As List(Of Galnelio.Artikel.Artikel) = Me.UserpartArtikelsuche1.Suche(m_PVModuleListMelvaTo.ConvertAll(AddressOf ModPVscout.ConvertPVModulToArtikel))
         ' Die Ergebnisliste zurückgeben
         fillListViewCopy(listPVmodule.ConvertAll(AddressOf ModPVscout.ConvertArtikelToPVmodul))
     End Sub
