@@ -42,7 +42,7 @@ Partial Public Class UserDachZeichnung
         ' 2 decimals. ret is only ever set to False, so an earlier False from the caller is kept.
         If gui_bis > hakenProQm Then
 
-            Dim msg As New Galnelio.Controls.StatusMonitor.Message(Namen.Warnung, String.Format(Namen.hakenProQmMax, gui_bis, DRound(hakenProQm, 2)), Namen.PluginProjekt, True, Namen.MehrInformationen)
+            Dim msg As New Galnelio.Controls.StatusMonitor.Message(Namen.Warnung, String.Format(Namen.hakenProQmMax, gui_bis, Math.Round(hakenProQm, 2)), Namen.PluginProjekt, True, Namen.MehrInformationen)
             Dim meldeobjekt As New Galnelio.Controls.StatusMonitor.Objekt(msg, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             meldungen.Add(meldeobjekt)
             ret = False
