@@ -130,7 +130,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 			.HeaderStyle = ColumnHeaderStyle.Clickable
 			.MultiSelect = False
 			.View = View.Details
-			.Font = ColorManager.fntListView
+			.Font = CType(Style.Font.ListView.getListViewFont(), System.Drawing.Font)
 			.Columns.Clear()
 
 			' Widths come from LstVwOverview so this table lines up with the overview. The columns
@@ -159,7 +159,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 			.HeaderStyle = ColumnHeaderStyle.Clickable
 			.MultiSelect = False
 			.View = View.Details
-			.Font = ColorManager.fntListView
+			.Font = CType(Style.Font.ListView.getListViewFont(), System.Drawing.Font)
 			.Columns.Clear()
 
 			Dim intSizeMutiple = CInt(LstVwOverview.Width / 35)

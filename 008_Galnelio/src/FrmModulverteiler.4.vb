@@ -23,7 +23,7 @@ Partial Public Class FrmModulverteiler
             .ColumnHeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
             .MultiSelect = False
             .View = System.Windows.Forms.View.Details
-            .Font = fontStandardText
+            .Font = CType(Style.Font.ListView.getListViewFont(), System.Drawing.Font)
             .Columns.Clear()
             Dim colWidth As Integer = CInt(.Width / 35)
             .Columns.Add(New ColumnHeader("Stock", colWidth * 2, HorizontalAlignment.Right))
