@@ -20,7 +20,7 @@ Partial Public Class FrmModulverteiler
             .TabIndex = 16
             .Top = 0
             .AllowColumnReorder = True
-            .ColumnHeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
+            .HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
             .MultiSelect = False
             .View = System.Windows.Forms.View.Details
             .Font = CType(Style.Font.ListView.getListViewFont(), System.Drawing.Font)
