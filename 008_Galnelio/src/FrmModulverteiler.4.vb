@@ -20,10 +20,10 @@ Partial Public Class FrmModulverteiler
             .TabIndex = 16
             .Top = 0
             .AllowColumnReorder = True
-            .ColumnHeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
+            .HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
             .MultiSelect = False
             .View = System.Windows.Forms.View.Details
-            .Font = fontStandardText
+            .Font = CType(Style.Font.ListView.getListViewFont(), System.Drawing.Font)
             .Columns.Clear()
             Dim colWidth As Integer = CInt(.Width / 35)
             .Columns.Add(New ColumnHeader("Stock", colWidth * 2, HorizontalAlignment.Right))
