@@ -193,6 +193,9 @@ Namespace Galnelio.Artikel
             End Set
         End Property
 
+        ''' <summary>Ob das Modul an der kurzen Seite geklemmt werden darf (Modulmaske: ja, nein, nicht angegeben), wie AluGrid es abfragt.</summary>
+        Public Property KurzeSeiteKlemmen As TriState = TriState.UseDefault
+
         ''' <summary>Dicke.</summary>
         Public Property Dicke_mm As Decimal
             Get
