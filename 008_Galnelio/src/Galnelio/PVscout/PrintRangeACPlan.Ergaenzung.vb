@@ -56,6 +56,103 @@ Namespace Galnelio.PVscout
             End Get
         End Property
 
+        ''' <summary>Ein Maß des Layouts (mm) in Zeichenkoordinaten, wie MillimeterInPixel.</summary>
+        Private Function ConvertMM(ByVal p_mm As Single) As Single
+            Return Me.MillimeterInPixel(p_mm)
+        End Function
+
+        ''' <summary>Ein Maß des Layouts (mm) im Druckbereich, wie MillimeterInPixel.</summary>
+        Private Function mmToDruckbereich(ByVal p_mm As Single) As Single
+            Return Me.MillimeterInPixel(p_mm)
+        End Function
+
+        ''' <summary>Die Größe, die der Text in der Schrift auf der Seite braucht (mm).</summary>
+        Private Function measureString(ByVal p_text As String, ByVal p_font As Font) As SizeF
+            Return PrintEngine.MeasureString(p_text, p_font)
+        End Function
+
+        ''' <summary>Die Zeichenfläche der aktuellen Seite.</summary>
+        Private ReadOnly Property m_Druck_Graphics As Graphics
+            Get
+                Return PrintEngine.Graphics
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Schreibt einen Eintrag in eine Zelle der Tabelle (Lage nach p_alignment); mit p_neueZeile
+        ''' rückt der Cursor wie bei Write in die nächste Zeile.
+        ''' </summary>
+        Private Sub druckeEintragInTabelle(ByVal p_text As String, ByVal p_font As Font, ByVal p_color As Color, ByVal p_x As Single, ByVal p_y As Single,
+                                           ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Write(p_text, p_font, p_color, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>
+        ''' Schreibt einen Tabellentext schwarz in seine Zelle. Die Lage in der Zelle gibt p_alignment;
+        ''' p_textAusrichtung (die Ausrichtung des Textes in sich) ist darin schon enthalten.
+        ''' </summary>
+        Private Sub druckeTabellenText(ByVal p_text As String, ByVal p_font As Font, ByVal p_textAusrichtung As VBVereinfacher.DrawStringAlignment, ByVal p_x As Single, ByVal p_y As Single,
+                                       ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Write(p_text, p_font, Color.Black, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>Schreibt einen Text mit dem Pinsel (einfarbig) in seine Zelle, wie druckeEintragInTabelle.</summary>
+        Private Sub druckeText(ByVal p_text As String, ByVal p_font As Font, ByVal p_brush As Brush, ByVal p_x As Single, ByVal p_y As Single,
+                               ByVal p_width As Single, ByVal p_height As Single, ByVal p_alignment As Alignment, ByVal p_neueZeile As Boolean)
+            Dim farbe As Color = Color.Black
+            If TypeOf p_brush Is SolidBrush Then
+                farbe = DirectCast(p_brush, SolidBrush).Color
+            End If
+            Write(p_text, p_font, farbe, p_x, p_y, p_width, p_height, p_alignment, p_neueZeile)
+        End Sub
+
+        ''' <summary>Schließt einen Block mit einer Leerzeile ab und lässt p_abstand (mm) zusätzlich frei.</summary>
+        Private Sub neueZeile(ByVal p_abstand As Single)
+            WriteTextLine()
+            m_CursorY += p_abstand
+        End Sub
+
+        ''' <summary>Ein Abstand des Layouts (mm) in Zeichenkoordinaten, wie Skaliere.</summary>
+        Private Function GetHoleUebereNormKonfiguration(ByVal p_mm As Single) As Single
+            Return Me.Skaliere(p_mm)
+        End Function
+
+        ''' <summary>Ein Betrag auf zwei Nachkommastellen gerundet (kaufmännisch).</summary>
+        Private Function RundeWert(ByVal p_wert As Decimal) As Decimal
+            Return Math.Round(p_wert, 2, MidpointRounding.AwayFromZero)
+        End Function
+
+        ''' <summary>Eine Zahl mit p_stellen Nachkommastellen und ihrer Einheit, für die Infobox des Deckblatts.</summary>
+        Private Function KuerzeZahl(ByVal p_wert As Decimal, ByVal p_stellen As Integer, ByVal p_einheit As String) As String
+            Return p_wert.ToString("N" & CStr(p_stellen)) & " " & p_einheit
+        End Function
+
+        ''' <summary>Der Stift der Leitungen des AC-Anschlussplans: schwarz in der normalen Strichstärke (getBlack025Solid).</summary>
+        Private Function Druck_ACAnschlussplan_Pen() As Pen
+            Return getBlack025Solid()
+        End Function
+
+        ''' <summary>Der gepunktete Stift des AC-Anschlussplans in der normalen Strichstärke (getBlack025Dotedt).</summary>
+        Private Function Druck_ACAnschlussplan_PenDotted() As Pen
+            Return getBlack025Dotedt()
+        End Function
+
+        ''' <summary>Das Symbol einer Sicherung im AC-Schaltplan, wie ZeichneSicherung.</summary>
+        Private Sub zeichneSicherungsSymbol(ByVal p_TypDerSicherung As Galnelio.Typ.Sicherungstyp, ByVal p_QuerFormat As Boolean, ByVal p_Pen As Pen, ByVal p_Brush As Brush,
+                                            ByVal p_Xstart As Single, ByVal p_Xende As Single, ByVal P_Xsicherung As Single, ByVal p_Y As Single, ByVal p_Breite As Single, ByVal p_Hoehe As Single)
+            Me.ZeichneSicherung(p_TypDerSicherung, p_QuerFormat, p_Pen, p_Brush, p_Xstart, p_Xende, P_Xsicherung, p_Y, p_Breite, p_Hoehe)
+        End Sub
+
+        ''' <summary>Nach einer neuen Blattgröße die Ränder und Spalten des Plans neu rechnen, wie ErrechneAbstaende.</summary>
+        Private Sub SetInitPaperSize()
+            Me.ErrechneAbstaende()
+        End Sub
+
+        ''' <summary>Der Zuschlag (mm) zur Texthöhe eines Tabellenkopfs, in Zeichenkoordinaten wie Skaliere.</summary>
+        Private Function HeaderAdditionHeight(ByVal p_mm As Single) As Single
+            Return Me.Skaliere(p_mm)
+        End Function
+
     End Class
 
 End Namespace

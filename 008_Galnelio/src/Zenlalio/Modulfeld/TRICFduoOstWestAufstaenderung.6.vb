@@ -16,7 +16,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
         ' Units form a row only if their Top_cm values are exactly equal. Sorting by Left_cm before
         ' grouping keeps each row's units left to right, and rows are added in ascending Y.
         Dim _Zeilen = (From _Generator In PVGeneratorEinheiten
-                       Where _Generator.DBIDGesonderteBehandlung = p_IDGesonderteBehandlung
+                       Where TypeOf _Generator Is GeneratorEinheitControl AndAlso DirectCast(_Generator, GeneratorEinheitControl).IDfuerGesonderteBehandlung = p_IDGesonderteBehandlung
                        Order By _Generator.Left_cm
                        Group By _ZeileY = _Generator.Top_cm Into Group
                        Order By _ZeileY).ToDictionary(Function(_Item) _Item._ZeileY, Function(_Item) _Item.Group.ToList())
@@ -40,7 +40,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                 _GeneratorEinheit.ModulfeldDaten = _ModulfeldDatenGenerator
 
                 Dim _IteratorSpalte As Integer = 0
-                For Each _Modul In (From _ItemModule In _GeneratorEinheit.PV_Module Order By _ItemModule.Bounds.X)
+                For Each _Modul In (From _ItemModule In _GeneratorEinheit.PV_Module Order By _ItemModule.Left_cm)
                     ' Column indices assume two modules per unit and run right to left inside a
                     ' unit. The leftmost module by X gets (g+1)*2 and the next gets (g+1)*2-1. For
                     ' example, the third unit in a row (g = 2) gives its modules columns 6 and 5,

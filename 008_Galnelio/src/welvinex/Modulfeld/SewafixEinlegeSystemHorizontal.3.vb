@@ -35,7 +35,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
         ' Target spacing is usable rail length over hook count, e.g. 10 m over CInt(20 m² × 2 per
         ' m²) = 40 gives 0.25 m. A zero count yields Infinity, which leaves each rail with 2
         ' points.
-        Dim maxAbstand As Double = laenge / CInt(Me.Modulflaeche * Me.getHakenProQmTheoretisch())
+        Dim maxAbstand As Double = laenge / CInt(Me.GeneratorFlaeche_m2 * Me.getHakenProQmTheoretisch())
 
         For Each schiene As Rail In Me.GrundSchienen
             Dim abstand As Double = maxAbstand
@@ -48,8 +48,8 @@ Partial Public Class SewafixEinlegeSystemHorizontal
             Dim anzSchienen As Integer = CInt(Math.Ceiling(Math.Max((schienenLaenge - 2 * einhalteLaenge) / abstand + 1, 2)))
             ' Roof edges are scaled by 1/10 into rail coordinates, then by 1/100 into the unit of
             ' Randabstand.
-            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.RandRechts / 10 - schiene.Right_cm) / 100
-            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RandUnten / 10 - schiene.Bottom_cm) / 100
+            Dim abstandRechts As Double = Math.Abs(Me.Roofelemente.Roofright_mm / 10 - schiene.Right_cm) / 100
+            Dim abstandUnten As Double = Math.Abs(Me.Roofelemente.RoofBottom_mm / 10 - schiene.Bottom_cm) / 100
 
             If abstandRechts <= Me.Randabstand OrElse abstandUnten <= Me.Randabstand Then
                 ' Ten percent more points, rounded up, e.g. 5 becomes 6.
@@ -68,12 +68,12 @@ Partial Public Class SewafixEinlegeSystemHorizontal
 
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
-                    ' Flat-roof rails run along Y, others along X. Points sit half a fixing width
+                    ' Flat-roof rails run along Y, others along X. Points sit half the rail width
                     ' across the rail.
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + einhalteLaenge * 100 + j * au))
                     Else
-                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + einhalteLaenge * 100 + j * au), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
@@ -90,9 +90,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 Dim position As PointF = New PointF
                 For j As Integer = 0 To anzSchienen - 1
                     If Me.IstFlachdach Then
-                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
+                        position = New PointF(CSng(schiene.positionInCM.X + CDbl(schiene.RailSize.Width) * 0.5), CSng(schiene.positionInCM.Y + randAbstand * 100 / 2 + j * teilung + versetzt * 100))
                     Else
-                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                        position = New PointF(CSng(schiene.positionInCM.X + randAbstand * 100 / 2 + j * teilung + versetzt * 100), CSng(schiene.positionInCM.Y + CDbl(schiene.RailSize.Height) * 0.5))
                     End If
 
                     Dim punkt As RafterPoint = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)
