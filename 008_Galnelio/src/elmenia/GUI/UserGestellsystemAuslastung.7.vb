@@ -90,14 +90,14 @@ Namespace elmenia.GUI
             Dim _dachkonst As DatenDachzeichnung
             Dim _haken As Haken
 
-            ' DirectCast throws unless the global drawing is a DatenDachzeichnung.
-            _dachkonst = DirectCast(Global_Variablen.Dachzeichnung, DatenDachzeichnung)
+            ' The current roof drawing of the project (ModPVscout.getAktuellesDach).
+            _dachkonst = DirectCast(ModPVscout.getAktuellesDach(), DatenDachzeichnung)
 
             Me.ModulUndHakenAnzeigen(DirectCast(_dachkonst.Modul, Galnelio.Artikel.PVModul), p_gewaehltesBfm)
             Me.ModulAnzeige.Visible = True
             Me.lblVorhandenesBfm.Visible = True
 
-            If _dachkonst.AusrichtungVertikal AndAlso Me.istBefestiungAufDachEindeckung(p_gewaehltesBfm) Then
+            If _dachkonst.DachKonstruktionenAusrichtungVertikal AndAlso Me.istBefestiungAufDachEindeckung(p_gewaehltesBfm) Then
                 Me.lblHinweisBfm.Text = ""
             ElseIf _dachkonst.Dachkonstruktion = Dachkonstruktion.PFETTENDACH Then
                 Me.lblHinweisBfm.Text = ""
@@ -127,9 +127,9 @@ Namespace elmenia.GUI
         Public Function DachKonstruktionenAusrichtungVertikal(ByVal p_gewaehltesBfm As Haken) As Boolean
             Dim _dach As DatenDachzeichnung
 
-            _dach = DirectCast(Global_Variablen.Dachzeichnung, DatenDachzeichnung)
+            _dach = DirectCast(ModPVscout.getAktuellesDach(), DatenDachzeichnung)
 
-            If _dach.AusrichtungVertikal AndAlso Me.istBefestiungAufDachEindeckung(p_gewaehltesBfm) Then
+            If _dach.DachKonstruktionenAusrichtungVertikal AndAlso Me.istBefestiungAufDachEindeckung(p_gewaehltesBfm) Then
                 Return True
             End If
 
