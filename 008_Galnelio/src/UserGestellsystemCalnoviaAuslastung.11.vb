@@ -211,7 +211,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 ' Base rails are checked against the spacing of the rails lying on them, not
                 ' against the fixing spacing.
                 Dim abstand_m As Double = CDbl(abstandGrundSchiene_m)
-                Dim Schienentyp As Calnovia.Typ.Schienentyp = CType(Traegerprofil.Schienentyp, Calnovia.Typ.Schienentyp)
+                Dim Schienentyp As Calnovia.Typ.Schienentyp = Traegerprofil.getSchienentyp()
                 Dim tabellenwert As Decimal
                 ' With modules placed landscape the table is looked up with the module width,
                 ' otherwise with its length.
@@ -248,7 +248,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Dim auslastung As Double = 0
                 ' Rails are checked against the spacing of their fixing points.
                 Dim abstand_m As Double = CDbl(abstandBFM_m)
-                Dim Schienentyp As Calnovia.Typ.Schienentyp = CType(Traegerprofil.Schienentyp, Calnovia.Typ.Schienentyp)
+                Dim Schienentyp As Calnovia.Typ.Schienentyp = Traegerprofil.getSchienentyp()
                 Dim tabellenwert As Decimal
                 If g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.ModuleQuer Then
                     tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Breite_mm * 1000, Schneelast, Windlast)

@@ -115,7 +115,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 If Not h_lvi Is Nothing Then
                     ' Items match by Bezeichnung, not by reference, so every item with the same
                     ' name is checked.
-                    If CType(h_lvi.Tag, Calnovia.Typ.TraegerProfilArt).Bezeichnung = l_traegerprofilart.Bezeichnung Then
+                    If CType(h_lvi.Tag, Calnovia.Typ.TraegerProfilArt).TextKey = l_traegerprofilart.TextKey Then
                         h_lvi.Selected = True
                         h_lvi.Checked = True
                     Else
@@ -126,7 +126,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             Next
             For Each m_lvi As ListViewItem In lvAuslastungSchieneMt.Items
                 If Not m_lvi Is Nothing Then
-                    If CType(m_lvi.Tag, Calnovia.Typ.TraegerProfilArt).Bezeichnung = l_traegerprofilart.Bezeichnung Then
+                    If CType(m_lvi.Tag, Calnovia.Typ.TraegerProfilArt).TextKey = l_traegerprofilart.TextKey Then
                         m_lvi.Selected = True
                         m_lvi.Checked = True
                     Else
