@@ -151,7 +151,7 @@ Partial Public Class UserGestellsystemIXRATEC
             haken = CType(comboDachhaken.SelectedItem, IXRATEC.Artikel.Haken)
 
             ' Pic für Haken anzeigen
-            setBildVonArtikel(ModPVscout.PfadArtikelbilder, haken.ArtikelNr, PictureBox_Haken)
+            setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderIXRATEC(), haken.ArtikelNr, PictureBox_Haken)
 
             ' Converts the fastener spacing from cm to m, e.g. 120 cm becomes 1.2.
             abstandBFM_m = CDbl(ModPVscout.getAktuellesDach().AbstandBefestigungsmittel_cm / 100)
@@ -219,10 +219,10 @@ Partial Public Class UserGestellsystemIXRATEC
             Else
 
                 ' Max Belastung des Hakens
-                maxZugkraft_kN = berechneZulaessigeHakenlast_kN(hakenG.getMaxZugkraft_kN(daten.Sparrenquerschnitt), iStndrwrkBrchng_mm, modul.Langseite_mm * 1000, cntLst_kN_pro_m2, glbLast_mm)
+                maxZugkraft_kN = berechneZulaessigeHakenlast_kN(hakenG.getMaxZugkraft_kN(daten.Sparrenquerschnitt), iStndrwrkBrchng_mm, modul.Laenge_mm * 1000, cntLst_kN_pro_m2, glbLast_mm)
                 ' Module sides are passed in metres, e.g. 1650 mm becomes 1.65. The fastener
                 ' spacing is used for both spacing arguments.
-                retHaeufigkeit_iDS = iDS(maxZugkraft_kN, abstandBFM_m, abstandBFM_m, modul.Langseite_mm / 1000, modul.Kurzseite_mm / 1000, 0.02D, N_Gestell, mitAusKgBe, False, daten.Dachkonstruktion)
+                retHaeufigkeit_iDS = iDS(maxZugkraft_kN, abstandBFM_m, abstandBFM_m, modul.Laenge_mm / 1000, modul.Breite_mm / 1000, 0.02D, N_Gestell, mitAusKgBe, False, daten.Dachkonstruktion)
 
                 ' Shows the result rounded to two decimals, e.g. 0.8467 becomes 0.85.
                 TextBox_haken_Belastung.Text = CStr(Math.Round(retHaeufigkeit_iDS, 2))

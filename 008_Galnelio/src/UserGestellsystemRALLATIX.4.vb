@@ -253,7 +253,7 @@ Partial Class UserGestellsystemRALLATIX
 
         ' These two hook articles rule out the hammer head. The box is unchecked and locked. Other
         ' hooks unlock it but do not restore an earlier check.
-        If tmpHAKEN.NummerString = "Haken_Auflast_Artikel" OrElse tmpHAKEN.NummerString = "Haken_Auflast_Artikel_2" Then
+        If tmpHAKEN.Artikelnummer = "Haken_Auflast_Artikel" OrElse tmpHAKEN.Artikelnummer = "Haken_Auflast_Artikel_2" Then
             Me.cbHammerKopf.Checked = False
             Me.cbHammerKopf.Enabled = False
             labHammerkopf.Enabled = False

@@ -119,8 +119,8 @@ Namespace elmenia.GUI
                 End If
             End If
 
-            Me.setBildVonArtikel(Global_Variablen.TexturPath, p_gewaehltesBfm.artNr, Me.plBildBFM)
-            Me.setBildVonArtikel(Global_Variablen.TexturPath, p_gewaehltesBfm.artNr, Me.plBildBFMDetail)
+            Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderElmenia(), p_gewaehltesBfm.artNr, Me.plBildBFM)
+            Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderElmenia(), p_gewaehltesBfm.artNr, Me.plBildBFMDetail)
 
         End Sub
 
