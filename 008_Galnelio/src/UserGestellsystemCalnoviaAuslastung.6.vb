@@ -77,10 +77,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' Items that are not a Klemmsystem leave the picture and values as they were.
             If TypeOf Me.comboModulKlemmen.SelectedItem Is Klemmsystem Then
                 Dim l_klemmsystem As Klemmsystem = CType(Me.comboModulKlemmen.SelectedItem, Klemmsystem)
-                If l_klemmsystem.Bild <> "" Then
-                    ' Bild names a manifest resource in this assembly. An unknown name gives no
+                If l_klemmsystem.NameResourceStreamIcon <> "" Then
+                    ' NameResourceStreamIcon names a manifest resource in this assembly. An unknown name gives no
                     ' stream, the Bitmap constructor throws, and the Catch below handles it.
-                    Me.pictureBox_ModulKlemmen.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(l_klemmsystem.Bild))
+                    Me.pictureBox_ModulKlemmen.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(l_klemmsystem.NameResourceStreamIcon))
                     Me.pictureBox_ModulKlemmen.Visible = True
                 Else
                     Me.pictureBox_ModulKlemmen.Visible = False
