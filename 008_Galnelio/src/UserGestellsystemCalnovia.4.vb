@@ -26,7 +26,7 @@ Partial Public Class UserGestellsystemCalnovia
         End If
         ' Singlefix with a KlickTop hook gets only KlickTop clamps, whatever the frame type. Both
         ' casts expect the system and hook combos to hold a selection of these types.
-        If CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).is(
+        If CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(
                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) AndAlso
            CType(comboHakenVariante.SelectedItem, Calnovia.Artikel.Haken).istKlickTop Then
             For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlickTopKlemmsysteme()
@@ -83,7 +83,7 @@ Partial Public Class UserGestellsystemCalnovia
                 ' the Bitmap constructor throw, which hides the panel and disables the height
                 ' fields.
                 pnlModulMittelklemmen.BackgroundImage =
-                    New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(modulklemmentyp.getImageName))
+                    New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(modulklemmentyp.NameResourceStreamIcon))
                 pnlModulMittelklemmen.Visible = True
                 txtMittelklemmenHoehe.Enabled = True
                 ' Middle and end clamps both take the same clamp height.
@@ -110,7 +110,7 @@ Partial Public Class UserGestellsystemCalnovia
                     New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(
                         (CType(Me.comboTraegerProfilArt.
                             SelectedItem, Calnovia.Typ.TraegerProfilArt)).
-                            getImageName))
+                            NameResourceStreamIcon))
                 pnlBild_TraegerProfilArt.Visible = True
             End If
         Catch ex As Exception
@@ -142,7 +142,7 @@ Partial Public Class UserGestellsystemCalnovia
     Private Sub cbKlickTop_CheckedChanged(sender As Object, e As EventArgs)
         ' KlickTop is only enabled for Singlefix. After the change, the hook variant is reset to
         ' its first entry.
-        If Not CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).is(
+        If Not CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(
                 PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
             setKlickTopEnabled(False)
         Else
@@ -153,7 +153,7 @@ Partial Public Class UserGestellsystemCalnovia
     End Sub
 
     Private Sub comboHakenVariante_CheckedChanged(sender As Object, e As EventArgs)
-        If Not CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).is(
+        If Not CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(
                 PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
             setKlickTopEnabled(False)
         Else

@@ -131,7 +131,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' The load suffix goes only on two-layer systems with no static module fields. It needs a
         ' selected system type and at least one entry in ListViewBfms, whose first tag must be a
         ' Haken.
-        If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).equalsTyp(PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG) AndAlso CType(My.Application.MainForm, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.StatikModulfelder.Count = 0 Then
+        If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG) AndAlso CType(My.Application.MainForm, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.StatikModulfelder.Count = 0 Then
 
             ' NwP49 hooks put one suffix on rails and the other on traverses; every other hook
             ' gets them the other way round.
