@@ -100,7 +100,7 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
 
             ' Runs for every system type; with no hook selected, reading the article number fails
             ' and the picture is left as it was.
-            Me.setBildVonArtikel(Calnovia.Artikel.ArtikelBildPfad, CType(Me.comboDachhaken.GetItem, Calnovia.Artikel.Haken).Artikelnummer, Me.pbBFM)
+            Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderCalnovia(), CType(Me.comboDachhaken.GetItem, Calnovia.Artikel.Haken).Artikelnummer, Me.pbBFM)
 
         Catch ex As Exception
         End Try

@@ -146,8 +146,8 @@ ProfilAuswahlZuruecksetzen:
         End If
 
         ' Both picture boxes get their own Bitmap of the same article picture.
-        Me.setBildVonArtikel(getBildpfad(), p_gewaehltesBfm.Artikelnummer, Me.pbBefestigungsmittel)
-        Me.setBildVonArtikel(getBildpfad(), p_gewaehltesBfm.Artikelnummer, Me.pbBefestigungsmittelGross)
+        Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderCalnovia(), p_gewaehltesBfm.Artikelnummer, Me.pbBefestigungsmittel)
+        Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderCalnovia(), p_gewaehltesBfm.Artikelnummer, Me.pbBefestigungsmittelGross)
 
     End Sub
 
