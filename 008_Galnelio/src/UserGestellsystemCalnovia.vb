@@ -147,9 +147,9 @@ Partial Class UserGestellsystemCalnovia
                 If Me.cBox_Befestigungsmittel.Items.Count > 0 Then
                     Dim i As Integer = 0
 
-                    ' Fasteners are matched by their Bezeichnung, not by object identity.
+                    ' Fasteners are matched by their TextKey, not by object identity.
                     For Each Typ As Calnovia.Typ.Befestigungsmittel In Me.cBox_Befestigungsmittel.Items
-                        If Typ.Bezeichnung = CalnoviaGestell.CalnoviaDacheindeckung.Bezeichnung Then
+                        If Typ.TextKey = CalnoviaGestell.CalnoviaDacheindeckung.TextKey Then
                             Me.cBox_Befestigungsmittel.SelectedIndex = i
                             Exit For
                         End If
