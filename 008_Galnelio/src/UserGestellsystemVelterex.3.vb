@@ -51,6 +51,14 @@ Partial Public Class UserGestellsystemVelterex
     End Sub
 
     ''' <summary>
+    ''' Zeigt oder verbirgt die Zeile der Geländekategorie-Verfeinerung (Beschriftung und Auswahl).
+    ''' </summary>
+    Private Sub setVerfeinerungSichtbar(ByVal p_Sichtbar As Boolean)
+        Me.LabelVerfeinerung.Visible = p_Sichtbar
+        Me.ComboBoxVerfeinerung.Visible = p_Sichtbar
+    End Sub
+
+    ''' <summary>
     ''' Returns True only when the country and category match a case. Otherwise the refinement row
     ''' is hidden and False is returned.
     ''' </summary>
