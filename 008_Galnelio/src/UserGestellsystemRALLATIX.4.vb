@@ -221,6 +221,16 @@ Partial Class UserGestellsystemRALLATIX
 
     End Sub
 
+    ''' <summary>
+    ''' Zeigt oder verbirgt die Grundprofil-Auswahl (Beschriftung, Auswahl und Bild), wie
+    ''' setTextUndVisibleTrägerProfil die Trägerprofil-Auswahl.
+    ''' </summary>
+    Private Sub setVisibleGrundProfil(ByVal p_Value As Boolean)
+        Me.labGrundprofil.Visible = p_Value
+        Me.comboGrundProfilArt.Visible = p_Value
+        Me.pbGrundprofil.Visible = p_Value
+    End Sub
+
     Private Sub setTextUndVisibleTrägerProfil(ByVal p_Value As Boolean, Optional ByVal p_TextKey As String = "")
         Me.labGestellsystemTraegerSchiene.Visible = p_Value
         Me.comboTraegerProfilArt.Visible = p_Value
