@@ -139,6 +139,13 @@ Partial Public Class UserGestellsystemCalnovia
         cbHolzschrauben.Checked = True
     End Sub
 
+    ''' <summary>
+    ''' Gibt die KlickTop-Auswahl frei oder sperrt sie (KlickTop gibt es nur bei SingleFix).
+    ''' </summary>
+    Private Sub setKlickTopEnabled(ByVal p_Enabled As Boolean)
+        Me.cbKlickTop.Enabled = p_Enabled
+    End Sub
+
     Private Sub cbKlickTop_CheckedChanged(sender As Object, e As EventArgs)
         ' KlickTop is only enabled for Singlefix. After the change, the hook variant is reset to
         ' its first entry.
