@@ -205,9 +205,9 @@ Namespace Zenlalio.GUI
             End If
 
             If bitmap IsNot Nothing Then
-                Me.DachhakenImage.Image = bitmap
+                Me.pbBFM.Image = bitmap
             Else
-                Me.DachhakenImage.Visible = False
+                Me.pbBFM.Visible = False
             End If
         End Sub
 
