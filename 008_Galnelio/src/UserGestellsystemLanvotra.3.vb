@@ -11,7 +11,7 @@ Partial Public Class UserGestellsystemLanvotra
 
     Private Sub comboModulKlemmen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Stop when nothing is selected, so the cast below never sees an empty selection.
-        If ComboHelper.GetSelectedIndex(comboModulKlemmen) = -1 Then Exit Sub
+        If comboModulKlemmen.SelectedIndex = -1 Then Exit Sub
         Try
 
             ' Items of any other type leave the spacing label as it was.
@@ -20,7 +20,7 @@ Partial Public Class UserGestellsystemLanvotra
                 '# Geänderte Einstellungen übernehmen
                 With CType(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem)
                     labModulabstandHorizontal_mm.Visible = True
-                    labModulabstandHorizontal_mm.TextValue = CStr(.ModulabstandHorizontal_mm)
+                    labModulabstandHorizontal_mm.TextValue = CStr(.SpaltZwischenDenModulen_mm)
                 End With
 
             End If
@@ -34,7 +34,7 @@ Partial Public Class UserGestellsystemLanvotra
     End Sub
 
     Private Sub comboGestellsystemTyp_SelectedIndexChanged(p_sender As Object, p_e As EventArgs)
-        Dim da As PVscout.Dachzeichnung.DatenDachzeichnung = dachzeichnung.DatenDachzeichnung
+        Dim da As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         Dim isDiv As Boolean = False
 
         ' Zweilagig always gets the screw label; only Einlagig depends on the roof construction.
@@ -73,7 +73,7 @@ Partial Public Class UserGestellsystemLanvotra
     End Sub
 
     Private Sub setHolzSchraubenSichtbarUndOderAktiv()
-        Dim da As PVscout.Dachzeichnung.DatenDachzeichnung = dachzeichnung.DatenDachzeichnung
+        Dim da As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         Dim isDiv As Boolean = False
 
         If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN Then
