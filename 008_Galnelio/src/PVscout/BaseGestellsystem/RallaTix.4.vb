@@ -172,7 +172,7 @@ Partial Public Class RallaTix
     Private Function calcAnzahlKreuzverbinder(ByVal p_DatenDachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Integer
         Dim Anzahl As Integer
         'Kreuzverbinder nur bei Flachdach nötig
-        If getSelectedDachtyp(p_DatenDachzeichnung.bDachart()) <> Galnelio.Typ.Dachart.FLACHDACH Then Return 0
+        If p_DatenDachzeichnung.Dachart <> Galnelio.Typ.Dachart.FLACHDACH Then Return 0
         'Zählt die Anzahl der Kreuzungen
         For Each item In p_DatenDachzeichnung.ListeModulfelder
             ' Only Modulfield entries add crossings; other items in the list are skipped.
@@ -207,7 +207,7 @@ Partial Public Class RallaTix
             Dim listGrundSchiene2 As List(Of GraphicsPath) = Nothing
 
             'Pfettendach ist getrennt von Sparrendach daher gibt es dort keine Schrägschienen
-            If getSelectedDachtyp(p_DDZ.bDachkonstruktion) = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
+            If p_DDZ.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
 
             ElseIf getIstZweilageGrundtraeger() = True Then
                 ' Second-layer rails are passed only for two-layer base rails on a roof that is
@@ -222,7 +222,7 @@ Partial Public Class RallaTix
                     Return Me.getListeProfilverbindeLaengsGraphicsPath(listGrundSchiene.ToArray(), If(listGrundSchiene2 Is Nothing, Nothing, listGrundSchiene2.ToArray()), Nothing, Nothing).Count
                 End If
             End If
-        ElseIf getSelectedDachtyp(p_DDZ.bDachart()) = Galnelio.Typ.Dachart.FLACHDACH Then
+        ElseIf p_DDZ.Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
             Return Me.calcAnzahlVerbinderGrundschieneFlach(p_DDZ)
         End If
         Return -1
@@ -237,7 +237,7 @@ Partial Public Class RallaTix
             Dim listQuerSchiene As List(Of GraphicsPath) = Nothing
             Dim listGrundSchiene As List(Of GraphicsPath) = Nothing
 
-            If getSelectedDachtyp(p_DDZ.bDachart()) = Galnelio.Typ.Dachart.FLACHDACH Then
+            If p_DDZ.Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
                 ' Base rails take part in the cross-rail count only on flat roofs; otherwise
                 ' Nothing is passed.
                 listGrundSchiene = getListeSchienenGraphicsPath(p_DDZ.getElementPathArray(getArtikelIDSchrägschienen(Me.getIstZweilageGrundtraeger), -1))
