@@ -40,7 +40,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Me.WerteGeaendert = False
         ' The parent form must be a FrmGestellsystem, or CType throws here.
-        Me.fuelleDacheindeckungen(CType(Me.ParentForm, FrmGestellsystem).Dachart, ProjektVerwaltung.AktuellesProjekt.Dacheindeckung)
+        Me.fuelleDacheindeckungen(CType(Me.ParentForm, FrmGestellsystem).Dachart, ModPVscout.getAktuellesDach().Dacheindeckung)
 
         ' The first matching flag wins. The trapezoid type is tested by class only after all three
         ' flags are false.
@@ -175,8 +175,8 @@ Partial Public Class UserGestellsystemAuslastung
         ' range, gives 30.
         If myElmenia.SonnenEinfallwinkel_grad < 1 Or myElmenia.SonnenEinfallwinkel_grad > 90 Then
             Try
-                If ProjektVerwaltung.AktuellesProjekt IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung > 1 Then
-                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ProjektVerwaltung.AktuellesProjekt.Gestellsystem.Neigung)
+                If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.Gestellsystem IsNot Nothing AndAlso ModPVscout.g_projekt.Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.g_projekt.Gestellsystem.NeigungWinkel_Grad)
                 Else
                     CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
