@@ -45,7 +45,7 @@ Partial Public Class UserGestellsystemAuslastung
         Catch ex As Exception
             ' A missing resource stream makes the Bitmap constructor throw. Only the label is
             ' hidden; the picture box keeps its previous image.
-            Kernel.Debug("Fehler beim Schienenbild Mt: " & ex.Message & " - " & ex.StackTrace)
+            System.Diagnostics.Debug.WriteLine("Fehler beim Schienenbild Mt: " & ex.Message & " - " & ex.StackTrace)
             Me.labAuslastungSchieneMt.Visible = False
         End Try
 
@@ -70,7 +70,7 @@ Partial Public Class UserGestellsystemAuslastung
                 End If
             End If
         Catch ex As Exception
-            Kernel.Debug("Fehler beim Schienenbild Mt: " & ex.Message & " - " & ex.StackTrace)
+            System.Diagnostics.Debug.WriteLine("Fehler beim Schienenbild Mt: " & ex.Message & " - " & ex.StackTrace)
             Me.labAuslastungSchieneMt.Visible = False
         End Try
 
@@ -94,7 +94,7 @@ Partial Public Class UserGestellsystemAuslastung
             End If
         Catch ex As Exception
             ' Any failure while loading the picture hides the Gt label.
-            Kernel.Debug("Fehler beim Schienenbild Gt: " & ex.Message & " - " & ex.StackTrace)
+            System.Diagnostics.Debug.WriteLine("Fehler beim Schienenbild Gt: " & ex.Message & " - " & ex.StackTrace)
             Me.labAuslastungSchieneGt.Visible = False
         End Try
 

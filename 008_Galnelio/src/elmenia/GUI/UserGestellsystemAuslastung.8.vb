@@ -39,7 +39,7 @@ Partial Public Class UserGestellsystemAuslastung
 
     Private Function getAnzahlZuSenderDks() As Integer
         Dim projektAktuell = CType(Me.ParentForm, FrmGestellsystem).Projekt
-        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(Dachmanager.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
 
         Dim schneeZus = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(projektAktuell, daten)
         Dim zusatzLast_schnee_kN_m2 As Decimal = schneeZus.Item2
@@ -101,7 +101,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' Spacing in metres is the roof's adjustment percentage times the factor of the chosen
         ' occupancy. For example, 80 % with factor 1.2 gives 0.96.
-        abstandBFMAktuell_m = CDbl(CType(Dachmanager.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).AnpassungDKAnzahl_prozent / 100 *
+        abstandBFMAktuell_m = CDbl(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).AnpassungDKAnzahl_prozent / 100 *
             CDec(CType(Me.comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung).Faktor))
 
         ' Only the explicit button call (True) goes through the module reset. A combo change
