@@ -33,7 +33,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
             For p_Zuschnitt = 0 To coTraufSchuerzenZuschnitten.Items.Count - 1
 
-                If CType(coTraufSchuerzenZuschnitten.Items(p_Zuschnitt), Galnelio.Typ.Base) = GSWelvotia.TraufSchuerzeZuschnitt Then
+                If CType(coTraufSchuerzenZuschnitten.Items(p_Zuschnitt), Galnelio.Typ.Base) = GSWelvotia.Zuschnitt Then
                     coTraufSchuerzenZuschnitten.SelectedIndex = p_Zuschnitt
                     Exit For
                 End If
@@ -67,7 +67,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
             cbOberflaeche.SelectedIndex = 0
         End If
 
-        txtEindeckungsHoehe.Text = GSWelvotia.EindeckungsHoehe.ToString()
+        txtEindeckungsHoehe.Text = GSWelvotia.Ziegelhoehe_mm.ToString()
 
         nudUeberdeckung.Value = GSWelvotia.Ueberdeckung
         Me.Ueberdeckung = nudUeberdeckung.Value
@@ -78,9 +78,9 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
 
         ' Zero means no height was saved, so a default is derived from the current roof covering.
         ' For example, BIBERSCHWANZ gives 45. A covering not listed gives 0.
-        If GSWelvotia.EindeckungsHoehe <> 0 Then
+        If GSWelvotia.Ziegelhoehe_mm <> 0 Then
 
-            txtEindeckungsHoehe.Text = CStr(GSWelvotia.EindeckungsHoehe)
+            txtEindeckungsHoehe.Text = CStr(GSWelvotia.Ziegelhoehe_mm)
 
         Else
 
