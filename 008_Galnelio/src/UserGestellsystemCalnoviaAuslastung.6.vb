@@ -77,10 +77,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' Items that are not a Klemmsystem leave the picture and values as they were.
             If TypeOf Me.comboModulKlemmen.SelectedItem Is Klemmsystem Then
                 Dim l_klemmsystem As Klemmsystem = CType(Me.comboModulKlemmen.SelectedItem, Klemmsystem)
-                If l_klemmsystem.Bild <> "" Then
-                    ' Bild names a manifest resource in this assembly. An unknown name gives no
+                If l_klemmsystem.NameResourceStreamIcon <> "" Then
+                    ' NameResourceStreamIcon names a manifest resource in this assembly. An unknown name gives no
                     ' stream, the Bitmap constructor throws, and the Catch below handles it.
-                    Me.pictureBox_ModulKlemmen.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(l_klemmsystem.Bild))
+                    Me.pictureBox_ModulKlemmen.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream(l_klemmsystem.NameResourceStreamIcon))
                     Me.pictureBox_ModulKlemmen.Visible = True
                 Else
                     Me.pictureBox_ModulKlemmen.Visible = False
@@ -115,7 +115,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 If Not h_lvi Is Nothing Then
                     ' Items match by Bezeichnung, not by reference, so every item with the same
                     ' name is checked.
-                    If CType(h_lvi.Tag, Calnovia.Typ.TraegerProfilArt).Bezeichnung = l_traegerprofilart.Bezeichnung Then
+                    If CType(h_lvi.Tag, Calnovia.Typ.TraegerProfilArt).TextKey = l_traegerprofilart.TextKey Then
                         h_lvi.Selected = True
                         h_lvi.Checked = True
                     Else
@@ -126,7 +126,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             Next
             For Each m_lvi As ListViewItem In lvAuslastungSchieneMt.Items
                 If Not m_lvi Is Nothing Then
-                    If CType(m_lvi.Tag, Calnovia.Typ.TraegerProfilArt).Bezeichnung = l_traegerprofilart.Bezeichnung Then
+                    If CType(m_lvi.Tag, Calnovia.Typ.TraegerProfilArt).TextKey = l_traegerprofilart.TextKey Then
                         m_lvi.Selected = True
                         m_lvi.Checked = True
                     Else

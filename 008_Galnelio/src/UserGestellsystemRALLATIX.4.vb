@@ -221,6 +221,16 @@ Partial Class UserGestellsystemRALLATIX
 
     End Sub
 
+    ''' <summary>
+    ''' Zeigt oder verbirgt die Grundprofil-Auswahl (Beschriftung, Auswahl und Bild), wie
+    ''' setTextUndVisibleTrägerProfil die Trägerprofil-Auswahl.
+    ''' </summary>
+    Private Sub setVisibleGrundProfil(ByVal p_Value As Boolean)
+        Me.labGrundprofil.Visible = p_Value
+        Me.comboGrundProfilArt.Visible = p_Value
+        Me.pbGrundprofil.Visible = p_Value
+    End Sub
+
     Private Sub setTextUndVisibleTrägerProfil(ByVal p_Value As Boolean, Optional ByVal p_TextKey As String = "")
         Me.labGestellsystemTraegerSchiene.Visible = p_Value
         Me.comboTraegerProfilArt.Visible = p_Value
@@ -253,7 +263,7 @@ Partial Class UserGestellsystemRALLATIX
 
         ' These two hook articles rule out the hammer head. The box is unchecked and locked. Other
         ' hooks unlock it but do not restore an earlier check.
-        If tmpHAKEN.NummerString = "Haken_Auflast_Artikel" OrElse tmpHAKEN.NummerString = "Haken_Auflast_Artikel_2" Then
+        If tmpHAKEN.Artikelnummer = "Haken_Auflast_Artikel" OrElse tmpHAKEN.Artikelnummer = "Haken_Auflast_Artikel_2" Then
             Me.cbHammerKopf.Checked = False
             Me.cbHammerKopf.Enabled = False
             labHammerkopf.Enabled = False
