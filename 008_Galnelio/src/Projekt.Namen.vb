@@ -851,6 +851,11 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die DC-Leistung der Anlage in kWp (Anlagenleistung_kWp: die Module aller Dächer).</summary>
+    Public Function getDcAnlagengroesse() As Double
+        Return Anlagenleistung_kWp
+    End Function
+
     Public Function getAnzahlModule() As Integer
         Return AnzahlModule
     End Function
