@@ -36,7 +36,7 @@ Partial Public Class Projekt
 
 #Region "Kombination"
 
-    Private Sub calcbuchsenundStecker(ByVal p_DataKombi As Galnelio.Auslegung.Kombination.Data)
+    Private Sub calcbuchsenundStecker(ByVal p_DataKombi As Auslegung.Kombination.Data)
 
         Dim Anzeige As Integer = 0
         ' Plug data is reset before it is collected again.
@@ -53,7 +53,7 @@ Partial Public Class Projekt
             For z As Integer = 0 To verkabelung.getkabelstreckenlistenarr.GetLength(0) - 1
 
                 For z2 As Integer = 0 To verkabelung.kabelstreckenlistenarr.GetLength(1) - 1
-                    Dim instance As Galnelio.Auslegung.Verkabelung.StreckeList = verkabelung.kabelstreckenlistenarr(z, z2)
+                    Dim instance As Auslegung.Verkabelung.StreckeList = verkabelung.kabelstreckenlistenarr(z, z2)
                     ' Each row is read only up to its first empty slot; entries after it are not
                     ' visited.
                     If instance Is Nothing Then Exit For

@@ -251,49 +251,6 @@ Partial Public Class Projekt
     End Property
 
     ''' <summary>
-    ''' Das Einspeisemanagement der Anlage, wie Auslegung und Ausdrucke es lesen: ob die
-    ''' Einspeisebegrenzung aktiv ist (EinspeisebegrenzungAktiv) und nach welcher Regel
-    ''' (die Einspeiseregelung des Wechselrichterfilters).
-    ''' </summary>
-    Public Class EinspeisemanagementDaten
-
-        Private ReadOnly m_Projekt As Projekt
-
-        Public Sub New(ByVal p_Projekt As Projekt)
-            m_Projekt = p_Projekt
-        End Sub
-
-        Public ReadOnly Property Aktiv As Boolean
-            Get
-                Return m_Projekt.EinspeisebegrenzungAktiv
-            End Get
-        End Property
-
-        Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
-            Get
-                If m_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
-                Return m_Projekt.FilterWechselrichter.Einspeiseregelung
-            End Get
-        End Property
-
-        Public ReadOnly Property Regelung As Galnelio.Typ.Einspeiseregelung
-            Get
-                Return Einspeiseregelung
-            End Get
-        End Property
-
-    End Class
-
-    Private m_Einspeisemanagement As EinspeisemanagementDaten
-
-    Public ReadOnly Property Einspeisemanagement() As EinspeisemanagementDaten
-        Get
-            If m_Einspeisemanagement Is Nothing Then m_Einspeisemanagement = New EinspeisemanagementDaten(Me)
-            Return m_Einspeisemanagement
-        End Get
-    End Property
-
-    ''' <summary>
     ''' Der Verbrauch des Projekts, wie die Speicherauswahl ihn liest: SpeicherDaten.Eigenverbrauchsanteil
     ''' ist der Eigenverbrauchswert des Lastprofils in Prozent (Lastprofil_EigenverbrauchWert).
     ''' </summary>
