@@ -20,7 +20,7 @@ Partial Public Class UserGestellsystemMiveTro
 
         Public Overrides Function ToString() As String
             ' A length of 12 displays as "1200" followed by the translated unit text.
-            Return CStr(CType(m_Schiene, Schiene).SchienenLaenge_mm * 100) & Base.tt(3878)
+            Return CStr(CType(m_Schiene, Schiene).SchienenLaenge_mm * 100) & PVscout.Sprache.Sprache.getText(3878)
         End Function
 
         Public ReadOnly Property Schiene As Schiene
