@@ -242,7 +242,7 @@ Partial Public Class UserGestellsystemIXRATEC
             Me.lb_BodenSparrenhalter.Items.Add(String.Format(""))
 
         ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
-            Me.lb_BodenSparrenhalter.Items.Add(Galnelio.Sprache.Sprachverwaltung.getText(""))
+            Me.lb_BodenSparrenhalter.Items.Add(Galnelio.Sprache.Sprache.getText(""))
 
         End If
         If Me.lb_BodenSparrenhalter.Items.Count > 0 Then
