@@ -68,14 +68,14 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 				listLaenge.Add(LaengeMaximalAnzahlModule(ConverterCalnoviaGestellTypen.ToSchiene(schienenTyp), dachneigung, modul.BreiteInMM / 1000, NormWindlast, NormSchneelast))
 			Next
 		ElseIf CType(comboGestellsystemTypUebergeordnet.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ) Then
-			traegerProfilArt = CType(getTraegerProfilArtenFixZ(), Calnovia.Typ.TraegerProfilArt())
+			traegerProfilArt = CType(Calnovia.Typ.TraegerProfilArt.getTraegerProfilArtenFixZ(), Calnovia.Typ.TraegerProfilArt())
 			For Each tpa As Calnovia.Typ.TraegerProfilArt In traegerProfilArt
 				Dim schienenTyp As Calnovia.Typ.Schienentyp = ConverterCalnoviaGestellTypen.ToSchienentyp(tpa)
 				listLaenge.Add(LaengeMaximalAnzahlModule(ConverterCalnoviaGestellTypen.ToSchiene(schienenTyp), dachneigung, modul.LaengeInMM / 1000, NormWindlast, NormSchneelast))
 				listLaenge.Add(LaengeMaximalAnzahlModule(ConverterCalnoviaGestellTypen.ToSchiene(schienenTyp), dachneigung, modul.BreiteInMM / 1000, NormWindlast, NormSchneelast))
 			Next
 		Else
-			traegerProfilArt = CType(getTraegerProfilArten(), Calnovia.Typ.TraegerProfilArt())
+			traegerProfilArt = CType(Calnovia.Typ.TraegerProfilArt.getTraegerProfilArten(), Calnovia.Typ.TraegerProfilArt())
 			For Each tpa As Calnovia.Typ.TraegerProfilArt In traegerProfilArt
 				Dim schienenTyp As Calnovia.Typ.Schienentyp = ConverterCalnoviaGestellTypen.ToSchienentyp(tpa)
 				listLaenge.Add(LaengeMaximalAnzahlModule(ConverterCalnoviaGestellTypen.ToSchiene(schienenTyp), dachneigung, modul.LaengeInMM / 1000, NormWindlast, NormSchneelast))

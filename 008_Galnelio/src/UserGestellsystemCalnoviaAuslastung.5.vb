@@ -42,7 +42,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Me.cmbSchiene.Items.Add(m_TraegerProfilArt)
             Next
         ElseIf CType(Me.cmbGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ Then
-            For Each m_TraegerProfilArt In getTraegerProfilartenFixZ()
+            For Each m_TraegerProfilArt In Calnovia.Typ.TraegerProfilArt.getTraegerProfilArtenFixZ()
                 m_lvi = New ListViewItem
                 m_lvi.Tag = m_TraegerProfilArt
                 m_lvi.Text = getBezeichnung(m_TraegerProfilArt)
@@ -51,7 +51,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Me.cmbSchiene.Items.Add(m_TraegerProfilArt)
             Next
         Else
-            For Each m_TraegerProfilArt In getTraegerProfilarten()
+            For Each m_TraegerProfilArt In Calnovia.Typ.TraegerProfilArt.getTraegerProfilArten()
                 m_lvi = New ListViewItem
                 m_lvi.Tag = m_TraegerProfilArt
                 m_lvi.Text = getBezeichnung(m_TraegerProfilArt)
@@ -88,7 +88,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
         ' ohne Modul oder ohne bekannten Rahmen alle Klemmen anbieten
         If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.Rahmen OrElse p_PVModul.Rahmen = Nothing Then
-            For Each m_Klemmsystem In getKlemmsysteme()
+            For Each m_Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsysteme()
                 Me.cmbKlemme.Items.Add(m_Klemmsystem)
             Next
             ' Returns before the selection logic, so no clamp is preselected in this case.
@@ -104,13 +104,13 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' Framed and frameless are checked separately; an empty frame name counts as
             ' frameless.
             If Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.Rahmen Then
-                For Each m_Klemmsystem In getKlemmsystemeRahmen()
+                For Each m_Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmen()
                     Me.cmbKlemme.Items.Add(m_Klemmsystem)
                 Next
             End If
 
             If p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.Rahmen.Name = "" Then
-                For Each m_Klemmsystem In getKlemmsystemeRahmenlos()
+                For Each m_Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
                     Me.cmbKlemme.Items.Add(m_Klemmsystem)
                 Next
             End If
