@@ -17,7 +17,7 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Sub comboTraegerProfilArt_SelectedValueChanged(sender As Object, e As System.EventArgs)
         Dim schienentyp As IXRATEC.Typ.Schienentyp = CType(comboTraegerProfilArt.SelectedItem, IXRATEC.Typ.Schienentyp)
         'Bild des Trägerprofils updaten
-        Me.setBildVonArtikel(getHersteller(), schienentyp.Artikelnummer, pbTraegerprofil)
+        Me.setBildVonArtikel(ModPfadangaben.getPfadArtikelbilderIXRATEC(), schienentyp.Artikelnummer, pbTraegerprofil)
         Dim abstandBFM_m As Double = CDbl(getAktuellesDach().AbstandBFM_cm / 100)
         'Auslastung neu berechnen
         BerechneAuslastungSchienen(CDec(abstandBFM_m))
