@@ -60,7 +60,7 @@ Partial Class UserGestellsystem
 
         Me.comboKlemmTyp.Items.Clear()
 
-        Dim l_Klemmsysteme() As Zenlalio.Typ.Klemmsystem = MontageSystem_.Typ.KLEMMEN_ARRAY()
+        Dim l_Klemmsysteme() As Zenlalio.Typ.Klemmsystem = Zenlalio.Typ.Klemmsystem.getKlemmsysteme()
 
         For Each l_Klemmsystem As Typ.Klemmsystem In l_Klemmsysteme
 
