@@ -134,13 +134,13 @@ Partial Public Class FrmWechselrichter
         ' partial sum.
         Try
             'summieren der Klemmen
-            If Not (Me.tbxANSZ1.Value Is Nothing) Then
+            If Not (Me.tbxANSZ1.Value = Nothing) Then
                 erg += DirectCast(Me.tbxANSZ1, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
             End If
-            If Not (Me.tbxANSZ2.Value Is Nothing) Then
+            If Not (Me.tbxANSZ2.Value = Nothing) Then
                 erg += DirectCast(Me.tbxANSZ2, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
             End If
-            If Not (Me.tbxANSZ3.Value Is Nothing) Then
+            If Not (Me.tbxANSZ3.Value = Nothing) Then
                 erg += DirectCast(Me.tbxANSZ3, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
             End If
         Catch ex As Exception

@@ -38,19 +38,6 @@ Partial Public Class UserFilterWechselrichter
 
 #Region "Sortieren der Listview WR"
 
-        ''' <summary>
-        ''' This comparer only sorts ascending; the column comes from SaL.Column.
-        ''' </summary>
-        Public Function Compare(ByVal x1 As System.Windows.Forms.ListViewItem, ByVal x2 As System.Windows.Forms.ListViewItem) As Integer Implements System.Collections.Generic.IComparer(Of System.Windows.Forms.ListViewItem).Compare
-            Select Case SaL.Column
-                ' Columns 1 and 2 sort by the Tag value as Decimal, not by the shown text, so 9
-                ' comes before 10 where text order would put "10" first. Each Tag in these columns
-                ' must convert to Decimal, or CDec throws.
-                Case 1, 2 : Return Decimal.Compare(CDec(x1.SubItems(SaL.Column).Tag), CDec(x2.SubItems(SaL.Column).Tag))
-            End Select
-            ' All other columns sort by subitem text, using the culture-aware String.Compare.
-            Return String.Compare(x1.SubItems(SaL.Column).Text, x2.SubItems(SaL.Column).Text)
-        End Function
 
 #End Region
 

@@ -10,7 +10,6 @@ Imports Calnovia.Montagesysteme
 Imports Galnelio.Berechnung
 Imports Galnelio.Artikel
 Imports Galnelio.Lastberechnung
-Imports ModMsgBox = GUI_Windows.Module_Windows
 
 Namespace GUI.Auslegung
     Partial Public Class UserFilterWechselrichter
