@@ -191,7 +191,6 @@ Partial Public Class FrmWechselrichter
         Next
 
         fm = New FrmLaenderFreigabe(System.Windows.Forms.Form.ActiveForm, DirectCast(Galnelio.Sprache.Uebersetzung.Titel(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(83738)), String), LaenderFreigabesliste, LF)
-        fm.Init()
 
         ' On cancel, neither the form-level release nor the inverter is touched.
         If (fm.ShowDialog()) <> System.Windows.Forms.DialogResult.OK Then
