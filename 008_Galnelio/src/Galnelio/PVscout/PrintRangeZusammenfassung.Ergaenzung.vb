@@ -53,5 +53,31 @@ Namespace Galnelio.PVscout
             Return Me.MehrereDaecher()
         End Function
 
+        ''' <summary>
+        ''' Die Textschlüssel der Zusammenfassung (PrintEngine.getText(Language.X)); jeder Schlüssel hält
+        ''' seinen eigenen Namen, wie die Schlüssel von My.Resources.
+        ''' </summary>
+        Private NotInheritable Class Language
+            Public Const CalculationVersionFieldName As String = "CalculationVersionFieldName"
+            Public Const CustomerDataHeadline As String = "CustomerDataHeadline"
+            Public Const DateFieldName As String = "DateFieldName"
+            Public Const DateFormat As String = "DateFormat"
+            Public Const ExternalLightningProtection As String = "ExternalLightningProtection"
+            Public Const InternalLightningProtection As String = "InternalLightningProtection"
+            Public Const LightningProtectionHeadline As String = "LightningProtectionHeadline"
+            Public Const No As String = "No"
+            Public Const NoLightningProtection As String = "NoLightningProtection"
+            Public Const NotRequired As String = "NotRequired"
+            Public Const OfferNumberFieldName As String = "OfferNumberFieldName"
+            Public Const ProjectDataHeadline As String = "ProjectDataHeadline"
+            Public Const ProjectNumberFieldName As String = "ProjectNumberFieldName"
+            Public Const Required As String = "Required"
+            Public Const Roof As String = "Roof"
+            Public Const SeparationDistance As String = "SeparationDistance"
+            Public Const UserDataHeadline As String = "UserDataHeadline"
+            Public Const VersionPvScoutFieldName As String = "VersionPvScoutFieldName"
+            Public Const Yes As String = "Yes"
+        End Class
+
     End Class
 End Namespace
