@@ -153,6 +153,47 @@ Namespace Galnelio.PVscout
             Return Me.Skaliere(p_mm)
         End Function
 
+        ''' <summary>
+        ''' Die Zählungen des AC-Plans je Unterverteilung für den Seitenumbruch: aus den Wechselrichtern
+        ''' des AC-Anschlussplans des Projekts (ACAnschlussPlan.getUnterverteilungen und
+        ''' getAnzahlWechselrichterInUnterverteilung).
+        ''' </summary>
+        Private NotInheritable Class ACAnschlussPlanHelper
+
+            Private Sub New()
+            End Sub
+
+            ''' <summary>Die Wechselrichter an einer Unterverteilung des Plans.</summary>
+            Friend Shared Function getAnzahlWechselrichterinUnterVerteilung(ByVal p_Projekt As Projekt, ByVal p_Unterverteilung As Integer) As Integer
+                If p_Projekt Is Nothing OrElse p_Projekt.ACPlan Is Nothing Then Return 0
+                Return p_Projekt.ACPlan.getAnzahlWechselrichterInUnterverteilung(p_Unterverteilung)
+            End Function
+
+            ''' <summary>Die Wechselrichter an allen Unterverteilungen des Plans (ohne die direkt angeschlossenen).</summary>
+            Friend Shared Function getAnzahlWechselrichterinAlleUnterVerteilungen(ByVal p_Projekt As Projekt) As Integer
+                If p_Projekt Is Nothing OrElse p_Projekt.ACPlan Is Nothing Then Return 0
+                Dim unterverteilungen As Integer() = p_Projekt.ACPlan.getUnterverteilungen()
+                If unterverteilungen Is Nothing Then Return 0
+                Dim anzahl As Integer = 0
+                For Each uv As Integer In unterverteilungen
+                    anzahl += p_Projekt.ACPlan.getAnzahlWechselrichterInUnterverteilung(uv)
+                Next
+                Return anzahl
+            End Function
+
+            ''' <summary>Ob die Wechselrichter der Unterverteilung auf eine Seite passen (höchstens die Höchstzahl je Seite).</summary>
+            Friend Shared Function isAnzahlWechselrichterinUnterVerteilungdurchmaximaleAnzahlWechselrichter(ByVal p_Anzahl As Integer, ByVal p_MaximaleAnzahl As Integer) As Boolean
+                Return p_MaximaleAnzahl <= 0 OrElse p_Anzahl <= p_MaximaleAnzahl
+            End Function
+
+            ''' <summary>Die Seiten einer Unterverteilung: ihre Wechselrichter durch die Höchstzahl je Seite, aufgerundet (z. B. 7 bei 3 je Seite: 3 Seiten).</summary>
+            Friend Shared Function getSeitenAnzahlProUnterVerteilung(ByVal p_Projekt As Projekt, ByVal p_MaximaleAnzahl As Integer, ByVal p_Anzahl As Integer) As Integer
+                If p_MaximaleAnzahl <= 0 Then Return 1
+                Return CInt(Math.Ceiling(p_Anzahl / p_MaximaleAnzahl))
+            End Function
+
+        End Class
+
     End Class
 
 End Namespace
