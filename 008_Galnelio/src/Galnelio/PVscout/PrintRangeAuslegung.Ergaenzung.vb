@@ -74,6 +74,11 @@ Partial Public Class PrintRangeAuslegung
         Me.druckeAuslegungRahmen(p_printingArea)
     End Sub
 
+    ''' <summary>Der Rahmen eines Schaltbilds, wie initialisiereDruckbereich.</summary>
+    Private Sub setzeDruckbereich(ByVal p_printingArea As RectangleF)
+        Me.initialisiereDruckbereich(p_printingArea)
+    End Sub
+
     ''' <summary>Der Rahmen eines Schaltbilds, wie druckeAuslegungRahmen.</summary>
     Private Sub initialisiereSchaltbild(ByVal p_printingArea As RectangleF)
         Me.druckeAuslegungRahmen(p_printingArea)
