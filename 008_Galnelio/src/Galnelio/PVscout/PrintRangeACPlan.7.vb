@@ -47,9 +47,9 @@ Partial Public Class PrintRangeACPlan
         Dim anzahlWrproVerteilung As Integer
         Dim gesamtAnzahlwrDrucken As Integer
 
-        If DirectCast(m_Projekt, ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem IsNot Nothing Then
+        If m_Projekt.ACPlan.m_arrACAnschlussplanWechselrichterItem IsNot Nothing Then
 
-            For Each itemWR As ACAnschlussPlan.ItemWechselrichter In DirectCast(m_Projekt, ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanWechselrichterItem
+            For Each itemWR As ACAnschlussPlan.ItemWechselrichter In m_Projekt.ACPlan.m_arrACAnschlussplanWechselrichterItem
                 If Not leerzelle Then
 
                     ' leerzelle is reset after every pass, so setting it skips counting only that
