@@ -33,8 +33,8 @@ Partial Public Class UserPraesentation
         ' Reset to False before raising, so the extension button stays hidden when no handler sets
         ' the flag.
         RaiseEvent testErweiterungenVorhanden(Me, New EventArgs(), erweiterungenVorhanden)
-        ucBtnStarteErweiterung.Aktiv = erweiterungenVorhanden
-        ucBtnStarteErweiterung.Visible = erweiterungenVorhanden
+        buErweiterungen.Aktiv = erweiterungenVorhanden
+        buErweiterungen.Visible = erweiterungenVorhanden
 
         If istAngebotLizenziert() Then
             cbAngebot.Visible = True
@@ -126,8 +126,8 @@ Partial Public Class UserPraesentation
         ' every activation, not only on a click.
         cbStueckliste_CheckedChanged(Me, Nothing)
 
-        pnlDatumstyp.Visible = zeigeDatumstyp()
-        lblDatumstyp.Visible = zeigeDatumstyp()
+        pnlDatumstyp.Visible = zeigeDatumBeiProjektdatenUndAusdruck()
+        lblDatumstyp.Visible = zeigeDatumBeiProjektdatenUndAusdruck()
 
         ' This only hides and clears the weather data option. Nothing in this method makes it
         ' visible again.
