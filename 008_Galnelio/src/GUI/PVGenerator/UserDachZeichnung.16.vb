@@ -73,7 +73,7 @@ Namespace GUI.PVGenerator
             'diese Schleife stößt die Nachbearbeitung an. Sie prüft die Verlängerbarkeit der PV-Module am 'freien' Ende
             For Each PVreihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In PVreihenLUTloseKlemmen.Values
                 'Bezug auf die gleiche linke Kante der PV Module der Reihe=PV reihe(0)
-                If Me.Roof1.RoofElemente.ListeSchienen(0).isVertical = True Then
+                If Me.Roof1.RoofElemente.ListeSchienen(0).IstVertikal = True Then
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' Only a module with no neighbour to its left is an open end. Inner
                         ' modules stay nichtVerlaengerbar.
@@ -96,12 +96,12 @@ Namespace GUI.PVGenerator
                                     ' module at 1000, edge at 900, gap 100, deltaX 90.
                                     If (PVm.PositionInMM.X - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
                                         deltaX = CSng((PVm.PositionInMM.X - verlangerteLastDK.GetLinkeKanteDerDachkonstruktiontmm()) * 0.9)
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante - deltaX), CSng(s.obereKante * 10))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm - deltaX), CSng(s.Top_cm * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width + deltaX) * 10), CSng(s.Height * 10))
                                         simLast = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
                                     Else
                                         deltaX = 0
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante - deltaX), CSng(s.Y0))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm - deltaX), CSng(s.Y0))
                                         simLastGroesse = New SizeF(CSng((deltaX) * 10), CSng(s.Height * 10))
                                         simLast = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
                                     End If
@@ -139,11 +139,11 @@ Namespace GUI.PVGenerator
                                     ' edge at 950, gap 50, deltaX 45.
                                     If (PVm.PositionInMM.X - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) > 3 Then '>3 reichlich mußes sein??
                                         deltaX = CSng((PVm.PositionInMM.X - verlangerteLastDK.GetRechteKanteDerDachkonstruktiontmm()) * 0.9)
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.rechteKante + deltaX), CSng(s.obereKante * 10))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Right_cm + deltaX), CSng(s.Top_cm * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width + deltaX) * 10), CSng(s.Height * 10))
                                     Else
                                         deltaX = 0
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.rechteKante + deltaX), CSng(s.obereKante * 10))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Right_cm + deltaX), CSng(s.Top_cm * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng(s.Height * 10))
                                     End If
 
@@ -158,7 +158,7 @@ Namespace GUI.PVGenerator
                             End If
                         End If
                     Next
-                ElseIf Me.Roof1.RoofElemente.ListeSchienen(0).isHorizontal = True Then
+                ElseIf Me.Roof1.RoofElemente.ListeSchienen(0).istHorizontal = True Then
                     For Each PVm As Galnelio.Dachzeichnung.Controls.PVModul In PVreihe
                         ' For horizontal rails, the open end is a module with nothing above it.
                         If Me.Dachzeichnung.RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, PVm, Me.Dachzeichnung.RoofElemente.ListePVModule) Is Nothing Then
@@ -177,11 +177,11 @@ Namespace GUI.PVGenerator
                                     ' of 3 and the same factor of 0.9 as the vertical case.
                                     If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
                                         deltaY = CSng((PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.Y0 - deltaY))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm * 10), CSng(s.Y0 - deltaY))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng((s.Height + deltaY) * 10))
                                     Else
                                         deltaY = 0
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.Y0 - deltaY))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm * 10), CSng(s.Y0 - deltaY))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng(s.Height * 10))
                                     End If
                                     Dim simLast2 As System.Drawing.RectangleF = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
@@ -218,11 +218,11 @@ Namespace GUI.PVGenerator
                                 For Each s As Galnelio.Dachzeichnung.Controls.Rail In getModultraegerUnterModul(PVm)
                                     If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
                                         deltaY = CSng((PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) * 0.9)
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.obereKante * 10))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm * 10), CSng(s.Top_cm * 10))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng((s.Height + deltaY) * 10))
                                     Else
                                         deltaY = 0
-                                        positionModulEnde = New System.Drawing.PointF(CSng(s.linkeKante * 10), CSng(s.Y0 - deltaY))
+                                        positionModulEnde = New System.Drawing.PointF(CSng(s.Left_cm * 10), CSng(s.Y0 - deltaY))
                                         simLastGroesse = New SizeF(CSng((s.Width) * 10), CSng(s.Height * 10))
                                     End If
                                     Dim simLast2 As System.Drawing.RectangleF = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
