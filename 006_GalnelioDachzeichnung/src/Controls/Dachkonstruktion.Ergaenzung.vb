@@ -156,6 +156,22 @@ Partial Class Dachkonstruktion
         End Get
     End Property
 
+    ''' <summary>
+    ''' Linker, rechter und unterer Rand der Dachkonstruktion in mm (left_cm/right_cm/Bottom_cm mal 10),
+    ''' wie der Generator sie gegen PVModul.PositionInMM rechnet.
+    ''' </summary>
+    Public Function GetLinkeKanteDerDachkonstruktiontmm() As Decimal
+        Return Me.left_cm * 10
+    End Function
+
+    Public Function GetRechteKanteDerDachkonstruktiontmm() As Decimal
+        Return Me.right_cm * 10
+    End Function
+
+    Public Function GetUntereKanteDerDachkonstruktiontmm(Optional ByVal p_vonLinksOben As Boolean = False) As Decimal
+        Return Me.Bottom_cm(p_vonLinksOben) * 10
+    End Function
+
 End Class
 
 End Namespace

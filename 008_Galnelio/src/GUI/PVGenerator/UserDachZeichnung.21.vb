@@ -67,7 +67,7 @@ Namespace GUI.PVGenerator
                 ' Only active points count, e.g. 5 points with 3 active give 3.
                 sRafterCount = 0
                 For Each punkt As RafterPoint In p_re.RafterPoints
-                    If punkt.Aktiv Then
+                    If punkt.IsActive Then
                         sRafterCount += 1
                     End If
                 Next

@@ -96,11 +96,11 @@ Namespace GUI.PVGenerator
                         For Each sparrenpunkt As RafterPoint In sparrenpunkte
                             ' Only active rafter points count here. The one-dimensional check
                             ' further down adds every rafter point inside the rail.
-                            If sparrenpunkt.Aktiv Then
-                                ' Centre of the rafter point, e.g. X = 78 and Groesse = 4 give 80.
+                            If sparrenpunkt.IsActive Then
+                                ' Centre of the rafter point, e.g. Left_cm = 78 and PointSize = 4 give 80.
                                 ' FindAll keeps list order, not coordinate order, so the sort
                                 ' below is needed.
-                                spannweiten.Add(sparrenpunkt.X + sparrenpunkt.Groesse * 0.5)
+                                spannweiten.Add(sparrenpunkt.Left_cm + sparrenpunkt.PointSize * 0.5)
                             End If
                         Next
 
@@ -117,8 +117,8 @@ Namespace GUI.PVGenerator
                         spannweiten.Add(abschiene.Bottom)
 
                         For Each sparrenpunkt As RafterPoint In sparrenpunkte
-                            If sparrenpunkt.Aktiv Then
-                                spannweiten.Add(sparrenpunkt.Y + sparrenpunkt.Groesse * 0.5)
+                            If sparrenpunkt.IsActive Then
+                                spannweiten.Add(sparrenpunkt.Top_cm + sparrenpunkt.PointSize * 0.5)
                             End If
                         Next
 
@@ -180,7 +180,7 @@ Namespace GUI.PVGenerator
                         For Each sparrenpunkt As RafterPoint In sparrenpunkte
                             ' Here every rafter point inside the rail counts, whether it is active
                             ' or not.
-                            spannweiten.Add(sparrenpunkt.X + sparrenpunkt.Groesse * 0.5)
+                            spannweiten.Add(sparrenpunkt.Left_cm + sparrenpunkt.PointSize * 0.5)
                         Next
 
                         'aufsteigend sortieren
@@ -196,7 +196,7 @@ Namespace GUI.PVGenerator
                         spannweiten.Add(schiene.Bottom)
 
                         For Each sparrenpunkt As RafterPoint In sparrenpunkte
-                            spannweiten.Add(sparrenpunkt.Y + sparrenpunkt.Groesse * 0.5)
+                            spannweiten.Add(sparrenpunkt.Top_cm + sparrenpunkt.PointSize * 0.5)
                         Next
 
                         'aufsteigend sortieren
