@@ -48,7 +48,7 @@ Partial Public Class UserDachZeichnung
                     ' Only a module with no neighbour on this side is a row end. The neighbour
                     ' search runs over all modules, not only this row.
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Left_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Left_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
                                 ' A rail whose edge already lies within 3 units of the
@@ -89,7 +89,7 @@ Partial Public Class UserDachZeichnung
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         ' The lookup position is the right edge moved inwards by the rail width
                         ' times 100, e.g. a width of 0.04 moves it by 4.
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Right_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Right_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
                                 If Not (Math.Abs(modultraeger.Right_cm - dk.Right_cm) > 3.0F) Then
@@ -120,7 +120,7 @@ Partial Public Class UserDachZeichnung
                 ' against the upper and lower construction edges on the Grundtraeger.
                 For Each m1 In values
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Top_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Top_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
                                 If Not (Math.Abs(grundtraeger.Top_cm - dk.top_cm(True)) > 3.0F) Then
@@ -148,7 +148,7 @@ Partial Public Class UserDachZeichnung
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
                         ' Bottom end, looked up from the bottom edge less the rail width times
                         ' 100.
-                        Dim dk1 = DirectCast(getDachkonstruktionBeiPosition(m1.Bottom_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk1 = DirectCast(getDachkonstruktionLautPos(m1.Bottom_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk1 IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
                                 If Not (Math.Abs(grundtraeger.Bottom_cm - dk1.Bottom_cm(True)) > 3.0F) Then
@@ -178,7 +178,7 @@ Partial Public Class UserDachZeichnung
                 ' the Modultraeger.
                 For Each m1 In values
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.OBEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Top_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Top_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
                                 If Not (Math.Abs(modultraeger.Top_cm - dk.top_cm(True)) > 3.0F) Then
@@ -202,7 +202,7 @@ Partial Public Class UserDachZeichnung
 
                 For Each m1 In values
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.UNTEN, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk1 = DirectCast(getDachkonstruktionBeiPosition(m1.Bottom_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk1 = DirectCast(getDachkonstruktionLautPos(m1.Bottom_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk1 IsNot Nothing Then
                             For Each modultraeger In getModultraegerUnterModul(m1)
                                 If Not (Math.Abs(modultraeger.Bottom_cm - dk1.Bottom_cm(True)) > 3.0F) Then
@@ -231,7 +231,7 @@ Partial Public Class UserDachZeichnung
                 ' Grundtraeger.
                 For Each m1 In values
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.LINKS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Left_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Left_cm, True, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
                                 If Not (Math.Abs(grundtraeger.Left_cm - dk.Left_cm) > 3.0F) Then
@@ -255,7 +255,7 @@ Partial Public Class UserDachZeichnung
 
                 For Each m1 In values
                     If RoofElemente.getPVModulLautRichtungVonReferenzModul(Richtung.RECHTS, m1, DirectCast(Dach.RoofElemente, RoofElemente).ListePVModule) Is Nothing Then
-                        Dim dk = DirectCast(getDachkonstruktionBeiPosition(m1.Right_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
+                        Dim dk = DirectCast(getDachkonstruktionLautPos(m1.Right_cm - p_SchienenbreiteZweidimensional_m * 100D, False, DachKonstruktionenAusrichtungVertikal, p_artDK), Galnelio.Dachzeichnung.Controls.Dachkonstruktion)
                         If dk IsNot Nothing Then
                             For Each grundtraeger In getGrundtraegerUnterModul(m1)
                                 If Not (Math.Abs(grundtraeger.Right_cm - dk.Right_cm) > 3.0F) Then

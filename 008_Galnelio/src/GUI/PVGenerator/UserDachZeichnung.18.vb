@@ -96,27 +96,27 @@ Partial Public Class UserDachZeichnung
             If Not p_naechstKleinerer Then
                 Dim maxDiff As Single = Single.MinValue
                 For Each dk As Dachzeichnung.Controls.Dachkonstruktion In Roof1.RoofElemente1.GesamteDachkonstruktionAufDach
-                    If dk.Typ = p_DkTypRefDk Then
+                    If dk.ArtDerDachkonstruktion = p_DkTypRefDk Then
                         Continue For
                     End If
                     ' Here the difference is negative, so the largest one is the closest beam
                     ' above. For example, with pos 100 and beams at 120 and 150, the diffs are -20
                     ' and -50, and 120 wins. On a tie the first beam found is kept.
-                    If CSng(dk.AbMauerwerk) > p_pos_cm AndAlso p_pos_cm - CSng(dk.AbMauerwerk) > maxDiff Then
-                        maxDiff = p_pos_cm - CSng(dk.AbMauerwerk)
+                    If CSng(dk.left_cm) > p_pos_cm AndAlso p_pos_cm - CSng(dk.left_cm) > maxDiff Then
+                        maxDiff = p_pos_cm - CSng(dk.left_cm)
                         ret = dk
                     End If
                 Next
             Else
                 Dim minDiff As Single = Single.MaxValue
                 For Each dk As Dachzeichnung.Controls.Dachkonstruktion In Roof1.RoofElemente1.GesamteDachkonstruktionAufDach
-                    If dk.Typ = p_DkTypRefDk Then
+                    If dk.ArtDerDachkonstruktion = p_DkTypRefDk Then
                         Continue For
                     End If
                     ' Here the difference is positive, so the smallest one is the closest beam
                     ' below.
-                    If CSng(dk.AbMauerwerk) < p_pos_cm AndAlso p_pos_cm - CSng(dk.AbMauerwerk) < minDiff Then
-                        minDiff = p_pos_cm - CSng(dk.AbMauerwerk)
+                    If CSng(dk.left_cm) < p_pos_cm AndAlso p_pos_cm - CSng(dk.left_cm) < minDiff Then
+                        minDiff = p_pos_cm - CSng(dk.left_cm)
                         ret = dk
                     End If
                 Next
@@ -125,24 +125,24 @@ Partial Public Class UserDachZeichnung
             If Not p_naechstKleinerer Then
                 Dim maxDiff As Single = Single.MinValue
                 For Each dk As Dachzeichnung.Controls.Dachkonstruktion In Roof1.RoofElemente1.GesamteDachkonstruktionAufDach
-                    If dk.Typ = p_DkTypRefDk Then
+                    If dk.ArtDerDachkonstruktion = p_DkTypRefDk Then
                         Continue For
                     End If
                     ' Horizontal reference: the same search runs on AbHoehe(True) instead of
                     ' AbMauerwerk.
-                    If CSng(dk.AbHoehe(True)) > p_pos_cm AndAlso p_pos_cm - CSng(dk.AbHoehe(True)) > maxDiff Then
-                        maxDiff = p_pos_cm - CSng(dk.AbHoehe(True))
+                    If CSng(dk.top_cm(True)) > p_pos_cm AndAlso p_pos_cm - CSng(dk.top_cm(True)) > maxDiff Then
+                        maxDiff = p_pos_cm - CSng(dk.top_cm(True))
                         ret = dk
                     End If
                 Next
             Else
                 Dim minDiff As Single = Single.MaxValue
                 For Each dk As Dachzeichnung.Controls.Dachkonstruktion In Roof1.RoofElemente1.GesamteDachkonstruktionAufDach
-                    If dk.Typ = p_DkTypRefDk Then
+                    If dk.ArtDerDachkonstruktion = p_DkTypRefDk Then
                         Continue For
                     End If
-                    If CSng(dk.AbHoehe(True)) < p_pos_cm AndAlso p_pos_cm - CSng(dk.AbHoehe(True)) < minDiff Then
-                        minDiff = p_pos_cm - CSng(dk.AbHoehe(True))
+                    If CSng(dk.top_cm(True)) < p_pos_cm AndAlso p_pos_cm - CSng(dk.top_cm(True)) < minDiff Then
+                        minDiff = p_pos_cm - CSng(dk.top_cm(True))
                         ret = dk
                     End If
                 Next
