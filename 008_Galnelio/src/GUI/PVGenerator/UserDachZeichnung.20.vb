@@ -62,7 +62,7 @@ Partial Public Class UserDachZeichnung
         _Schiene.ListeEckpunkteVonLinksUnten_m = getEckpunkteDachParalell_m(New PointF(_LinksSO_m, _UntenSO_m), _sizeSchiene_m)
         _Schiene.ModulfeldIDList = New List(Of Integer)
         _Schiene.Name = "" & _Schiene.ID.ToString()
-        _Schiene.Markiert = False
+        _Schiene.Selected = False
         ' Both rails get the same type. They differ only in their start point.
         _Schiene.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul
         p_DatenZ.ListeSchienen.Add(_Schiene)
@@ -73,7 +73,7 @@ Partial Public Class UserDachZeichnung
         _Schiene.ListeEckpunkteVonLinksUnten_m = getEckpunkteDachParalell_m(New PointF(_LinksSU_m, _UntenSU_m), _sizeSchiene_m)
         _Schiene.ModulfeldIDList = New List(Of Integer)
         _Schiene.Name = "" & _Schiene.ID.ToString()
-        _Schiene.Markiert = False
+        _Schiene.Selected = False
         _Schiene.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul
         p_DatenZ.ListeSchienen.Add(_Schiene)
     End Sub
@@ -125,7 +125,7 @@ Partial Public Class UserDachZeichnung
         _railTopSO.ListeEckpunkteVonLinksUnten_m = getEckpunkteDachParalell_m(New PointF(_LinksSO_m, _UntenSO_m), _sizeSchiene_m)
         _railTopSO.ModulfeldIDList = New List(Of Integer)
         _railTopSO.Name = "" & _railTopSO.ID.ToString()
-        _railTopSO.Markiert = False
+        _railTopSO.Selected = False
         _railTopSO.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul
         p_DatenZ.ListeSchienen.Add(_railTopSO)
 
@@ -135,7 +135,7 @@ Partial Public Class UserDachZeichnung
         _railTopSO.ListeEckpunkteVonLinksUnten_m = getEckpunkteDachParalell_m(New PointF(_LinksSU_m, _UntenSU_m), _sizeSchiene_m)
         _railTopSO.ModulfeldIDList = New List(Of Integer)
         _railTopSO.Name = "" & _railTopSO.ID.ToString()
-        _railTopSO.Markiert = False
+        _railTopSO.Selected = False
         _railTopSO.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul
         p_DatenZ.ListeSchienen.Add(_railTopSO)
     End Sub
