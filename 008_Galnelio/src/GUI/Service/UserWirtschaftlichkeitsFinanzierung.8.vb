@@ -192,17 +192,17 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         missingIncomeTax = New Galnelio.Controls.StatusMonitor.Objekt(
         Galnelio.Controls.StatusMonitor.Message.CHECKFAULT_MISSINGINCOMETAX, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
 
-        StatusMonitorControl.Instance.RemoveObjekt(missingIncomeTax)
+        RemoveObjekt(missingIncomeTax)
 
         missingIncomeTaxProzent = New Galnelio.Controls.StatusMonitor.Objekt(
          Galnelio.Controls.StatusMonitor.Message.CHECKFAULT_BUSINESSTAX, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
 
-        StatusMonitorControl.Instance.RemoveObjekt(missingIncomeTaxProzent)
+        RemoveObjekt(missingIncomeTaxProzent)
 
         ' if Income Tax not Set
         If checkSteuern.Checked And numericEinkommensteuer.Value <= 0 Then
 
-            StatusMonitorControl.Instance.AddObjekt(missingIncomeTax)
+            AddObjekt(missingIncomeTax)
 
         End If
 
@@ -212,7 +212,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             ' 10 raises the message.
             If numericHebesatz.Value < 100 Or numericMesszahl.Value > 10 Then
 
-                StatusMonitorControl.Instance.AddObjekt(missingIncomeTaxProzent)
+                AddObjekt(missingIncomeTaxProzent)
 
             End If
 
