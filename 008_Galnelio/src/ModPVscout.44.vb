@@ -44,6 +44,8 @@ Partial Public Module ModPVscout
 
 #Region "Member"
 
+    Private ReadOnly logger As New Galnelio.Log.Logger
+
 #End Region '// Member
 
 #Region "Member Methoden"
