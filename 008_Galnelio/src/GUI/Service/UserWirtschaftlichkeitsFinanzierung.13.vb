@@ -135,7 +135,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
             ' Period 2 starts the year after period 1 ends, e.g. end 12 gives start 13 and choices
             ' 13..20 for a 20-year feed-in period.
-            Me.periode2Von.Text = Translate("") & (selectedIndex + 1).ToString()
+            Me.periode2Von.Text = Galnelio.Translations.TranslationManager.Translate("") & (selectedIndex + 1).ToString()
 
             ' Alle einträge aus der liste löschen
             Me.comboPeriode2Bis.Items.Clear()
@@ -191,7 +191,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             Dim selectedIndex As Integer = CInt(Me.comboPeriode2Bis.Text)
 
             ' Die von wert der nächsten comboBox einstellen 
-            Me.periode3Von.Text = Translate("") & (selectedIndex + 1).ToString()
+            Me.periode3Von.Text = Galnelio.Translations.TranslationManager.Translate("") & (selectedIndex + 1).ToString()
 
             Me.comboPeriode3Bis.Items.Clear()
 
