@@ -20,7 +20,7 @@ Partial Public Class FrmKreditkonditionen
         ' at index CurrentVariante - 1.
         Dim CurrentVariante As Int32 = CInt(Mid(DirectCast(sender, Galnelio.Controls.ButtonLanguage).Name, 12))
 
-        Dim tempCtrl As Windows.Forms.Control
+        Dim tempCtrl As System.Windows.Forms.Control
 
         If TypeOf sender Is Galnelio.Controls.ButtonLanguage Then
 
@@ -73,7 +73,7 @@ Partial Public Class FrmKreditkonditionen
         ' Invalid input saves nothing and keeps the dialog open.
         If Me.CheckKonditionen Then
             Call SaveKreditKonditionen()
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         End If
     End Sub
