@@ -198,7 +198,7 @@ Partial Public Module ModPVscout
         ' stays local to this call.
         streamEingabe = getKlartextStream(KlarTextStandortePath, p_StandortID, p_StandortName).Stream
 
-        arrHäufigkeit = getEinstrahlungsHaufigkeiten(streamEingabe, p_Neigung_grad, p_Ausrichtung_grad)
+        arrHäufigkeit = Galnelio.Standort.Standort.getEinstrahlungsdaten(streamEingabe, p_Neigung_grad, p_Ausrichtung_grad)
 
         If Not streamEingabe Is Nothing Then
             ' Closing the reader also closes the location stream it wraps.

@@ -59,6 +59,11 @@ Namespace Galnelio.Sprache
         ''' <summary>Der Name der deutschen Kultur (die erste Sprache des Programms).</summary>
         Public Const GER As String = "de-DE"
 
+        ''' <summary>Die Formatangabe einer Festkommazahl mit der gegebenen Anzahl Nachkommastellen (z. B. "F2").</summary>
+        Public Shared Function NumInStringF(ByVal p_AnzahlNachkommastellen As Integer) As String
+            Return "F" & p_AnzahlNachkommastellen.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        End Function
+
         ''' <summary>
         ''' Setzt die Texte aller mehrsprachigen Controls der Sammlung in der eingestellten Sprache;
         ''' die übrigen Controls werden nach mehrsprachigen Kindern durchsucht (ein mehrsprachiges

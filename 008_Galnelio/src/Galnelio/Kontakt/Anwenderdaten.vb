@@ -75,6 +75,12 @@ Partial Public Class Anwenderdaten
         End Set
     End Property
 #Region "Banken"
+    ''' <summary>Die Homepage des Anwenders (Internet).</summary>
+    Public ReadOnly Property Homepage() As String
+        Get
+            Return m_Internet
+        End Get
+    End Property
     Public Property Internet() As String
         Get
             Return m_Internet

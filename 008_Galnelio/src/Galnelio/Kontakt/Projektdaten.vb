@@ -496,6 +496,10 @@ Public Class Projektdaten : Inherits Kontakt
 	''' <summary>Kundennummer des Projektkunden und Kommission des Auftrags, wie die Übernahmen sie setzen (gehalten).</summary>
 	Public Property Kundennummer As String
 	Public Property Kommission As Object
+	''' <summary>Programmversion, Angebotsnummer und Berechnungsversion für den Projektdatenblock der Zusammenfassung (gehalten; ohne Version entfällt deren Zeile).</summary>
+	Public Property pvScoutVersion As Version
+	Public Property Angebotsnummer As String
+	Public Property Berechnungsversion As String
 
 	Public Property Blitzschutz() As Boolean
 		Get
