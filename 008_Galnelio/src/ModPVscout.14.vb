@@ -313,6 +313,16 @@ Partial Public Module ModPVscout
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()
     End Function
 
+    ''' <summary>Der Speicher gehört zur Vollversion und folgt dem Akku-Schalter (ohne Lizenz False).</summary>
+    Public Function istSpeicherLizenziert() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion() AndAlso ModStyleVerwaltung.AkkuAktiv()
+    End Function
+
+    ''' <summary>Die Lastgangberechnung gehört zu den Verbrauchsdaten (ModStyleVerwaltung.VerbrauchAktiv).</summary>
+    Public Function istLastgangBerechnungAktiv() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
     Private Sub CADExportStart(ByVal sender As Object, ByVal e As Object)
         starteCADExport()
     End Sub
