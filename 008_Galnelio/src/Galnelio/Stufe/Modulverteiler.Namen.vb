@@ -1,0 +1,33 @@
+Namespace Galnelio.Stufe
+
+    ''' <summary>
+    ''' Der Artikel der Modulverteilerstufe unter den Namen, unter denen die Verschaltung ihn liest.
+    ''' </summary>
+    Partial Public Class Modulverteiler
+
+        ''' <summary>Der Modulverteiler-Artikel der Stufe (Modulverteiler).</summary>
+        Public ReadOnly Property Modulverteilerartikel() As Artikel.Modulverteiler
+            Get
+                Return m_Modulverteiler
+            End Get
+        End Property
+
+        ''' <summary>Die Bezeichnung des Modulverteiler-Artikels als Text; ohne Artikel leer.</summary>
+        Public ReadOnly Property Bezeichnung() As String
+            Get
+                If m_Modulverteiler Is Nothing OrElse m_Modulverteiler.Bezeichnung Is Nothing Then Return String.Empty
+                Return m_Modulverteiler.Bezeichnung.ToString()
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Vergleicht zwei Stufen ohne Verkabelung: die Stufe hält keine Verkabelung, der Vergleich
+        ''' ist daher der von Equals (Artikel und Anzahl).
+        ''' </summary>
+        Public Shared Function EqualsOhneVerkabelung(objA As Modulverteiler, objB As Modulverteiler) As Boolean
+            Return Global.Galnelio.Stufe.Modulverteiler.Equals(objA, objB)
+        End Function
+
+    End Class
+
+End Namespace
