@@ -16,13 +16,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_PL()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_PL()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenPL()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_PL()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenPL()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -35,13 +35,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_DE()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_DE()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenDe()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_DE()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenDE()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -52,13 +52,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_CH()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_CH()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenCH()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_CH()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenCH()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -69,13 +69,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_AT()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_AT()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenAT()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_AT()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenAT()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -86,13 +86,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_IT()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_IT()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenIT()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_IT()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenIT()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -120,13 +120,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_TR()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_TR()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenTR()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_TR()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenTR()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -137,13 +137,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_FR()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_FR()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenFR()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_FR()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenFR()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
@@ -154,13 +154,13 @@ Partial Public Class UserStandort
 	Private Sub init_SZ_WZ_UK()
 		'Schneelast setzen
 		comboSchneelastzone.Items.Clear()
-		For Each sz As Schneelastzone In Schneelastzonen_UK()
+		For Each sz As Schneelastzone In Schneelastzone.getSchneelastZonenUK()
 			comboSchneelastzone.Items.Add(sz)
 		Next
 
 		'Winlast setzen
 		comboWindlastzone.Items.Clear()
-		For Each wz As Windlastzone In Windlastzonen_UK()
+		For Each wz As Windlastzone In Windlastzone.getWindlastzonenUK()
 			comboWindlastzone.Items.Add(wz)
 		Next
 
