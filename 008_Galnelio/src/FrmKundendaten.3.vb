@@ -218,18 +218,18 @@ Partial Public Class FrmKundendaten
             Next
         End If
 
-        exportString = Globales.TempVerzeichnis
+        exportString = ModPfadangaben.getTempPath()
 
         saveFileDialogSTD = New SaveFileDialog
 
         exportFile = New System.IO.FileInfo(exportString)
 
         ' The folder is created first so the dialog's start directory exists.
-        If Not System.IO.Directory.Exists(Globales.TempVerzeichnis) Then
-            System.IO.Directory.CreateDirectory(Globales.TempVerzeichnis)
+        If Not System.IO.Directory.Exists(ModPfadangaben.getTempPath()) Then
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getTempPath())
         End If
 
-        exportFileString = Globales.TempVerzeichnis
+        exportFileString = ModPfadangaben.getTempPath()
 
         saveFileDialogSTD.Filter = m_toString.Invoke(77270)
 
