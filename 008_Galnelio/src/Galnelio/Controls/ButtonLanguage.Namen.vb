@@ -249,6 +249,17 @@ Namespace Galnelio.Controls
             Me.TextKey = p_textKey
         End Sub
 
+        ''' <summary>Ob der Knopf bedient werden kann, wie Enabled.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Aktiv As Boolean
+            Get
+                Return Me.Enabled
+            End Get
+            Set(ByVal value As Boolean)
+                Me.Enabled = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

@@ -104,6 +104,14 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+        ''' <summary>Die Auswahlliste selbst (dieses Steuerelement ist die Liste).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public ReadOnly Property ComboBox As Galnelio.Controls.ComboBox
+            Get
+                Return Me
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -40,6 +40,37 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property Value As String
 
+        ''' <summary>DoubleBuffered, von außen setzbar (die Designer der Masken setzen es).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Shadows Property DoubleBuffered As Boolean
+            Get
+                Return MyBase.DoubleBuffered
+            End Get
+            Set(ByVal value As Boolean)
+                MyBase.DoubleBuffered = value
+            End Set
+        End Property
+
+        Private m_ShowHeader As Boolean = True
+
+        ''' <summary>Zeigt oder verbirgt die Kopfzeile (header).</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ShowHeader As Boolean
+            Get
+                Return m_ShowHeader
+            End Get
+            Set(ByVal value As Boolean)
+                m_ShowHeader = value
+                header.Visible = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextDeutsch As String
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ParentPage As System.Windows.Forms.Control
+
     End Class
 
 End Namespace

@@ -107,6 +107,17 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property TextLanguage As String
 
+        ''' <summary>Der gezeigte Text (Wert) des Labels, wie Text.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property ItemText As String
+            Get
+                Return Me.Text
+            End Get
+            Set(ByVal value As String)
+                Me.Text = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace
