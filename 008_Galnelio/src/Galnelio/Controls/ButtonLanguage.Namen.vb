@@ -260,6 +260,27 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Draggable As Boolean
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Flat As Boolean
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NextControl As System.Windows.Forms.Control
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PreviousControl As System.Windows.Forms.Control
+        <System.ComponentModel.Browsable(False)> _
+        Public Property RelatedControl As System.Windows.Forms.Control
+        ''' <summary>Der gezeigte Text, wie Text.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguageText As String
+            Get
+                Return Me.Text
+            End Get
+            Set(ByVal value As String)
+                Me.Text = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

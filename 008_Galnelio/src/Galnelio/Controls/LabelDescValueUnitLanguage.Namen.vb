@@ -27,6 +27,9 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextKey As String
+
     End Class
 
 End Namespace

@@ -55,5 +55,19 @@ Partial Public Class PictureBoxLanguage
         End If
     End Sub
 
+    Private m_ToolTipText As String
+
+    ''' <summary>Der Tooltip-Text; ein gesetzter Text wird als Tooltip gezeigt (setToolTip).</summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Property ToolTipText As String
+        Get
+            Return m_ToolTipText
+        End Get
+        Set(ByVal value As String)
+            m_ToolTipText = value
+            If Not String.IsNullOrEmpty(value) Then Me.setToolTip(value)
+        End Set
+    End Property
+
 End Class
 End Namespace

@@ -311,7 +311,7 @@ Public Class TextboxDescValueUnitConverterLanguage
             End If
             Exit Sub
         Else
-            If IsNumeric(p_ValueInBaseUnit) = False Then Exit Sub
+            If Microsoft.VisualBasic.Information.IsNumeric(p_ValueInBaseUnit) = False Then Exit Sub
         End If
 
         Me.setValueInBaseUnit(CDec(p_ValueInBaseUnit))

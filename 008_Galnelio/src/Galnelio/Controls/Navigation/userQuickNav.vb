@@ -124,7 +124,7 @@ Partial Public Class UserQuickNav
 
 #Region "Sprache"
     Public Overrides Sub setLanguage()
-        ModPVscout.SetToolTip(Me.panBannerShow, Global.PVscout.Sprache.Sprache.getText(Enums.PVBasicLageText.en_maximize))
+        ModPVscout.SetToolTip(Me.panBannerShow, Global.PVscout.Sprache.Sprache.getText(Galnelio.Globals.Enums.PVBasicLageText.en_maximize))
     End Sub
 #End Region
 

@@ -73,5 +73,19 @@ Public Class RadioButtonLanguage
             Global.PVscout.Sprache.UiCtrlSprache.Remove(CType(Me, Galnelio.Language.IControlMultiLanguage))
         End If
     End Sub
+    ''' <summary>Die Beschriftung, wie Text.</summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Property RadioboxTypeName As String
+        Get
+            Return Me.Text
+        End Get
+        Set(ByVal value As String)
+            Me.Text = value
+        End Set
+    End Property
+
+    <System.ComponentModel.Browsable(False)> _
+    Public Property DefaultText As String
+
 End Class
 End Namespace
