@@ -666,4 +666,14 @@ Partial Public Class FrmMain
 
 #End Region
 
+    ''' <summary>Zeigt ein Objekt im Statusmonitor (wie StatusMonitor.EventHandling.setStatusMonitorSub).</summary>
+    Public Sub addStatusMonitorObjekt(ByVal p_Objekt As Galnelio.Controls.StatusMonitor.Objekt)
+        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
+    End Sub
+
+    ''' <summary>Nimmt die Einträge des Kanals p_Channel (der letzte Parameter ihrer Message) aus dem Statusmonitor.</summary>
+    Public Sub entferneStatusMonitorObjekt(ByVal p_Channel As String)
+        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, p_Channel)
+    End Sub
+
 End Class

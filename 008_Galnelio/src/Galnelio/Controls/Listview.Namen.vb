@@ -98,6 +98,17 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property SortColumn As Integer
 
+        ''' <summary>Die Spalte, nach der sortiert wird, wie SortColumn.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property SortCol As Integer
+            Get
+                Return Me.SortColumn
+            End Get
+            Set(ByVal value As Integer)
+                Me.SortColumn = value
+            End Set
+        End Property
+
 
         ''' <summary>Das eingebettete Steuerelement dieses Namens, wie GetEmbeddedControl.</summary>
         Public Function getContainingEmbeddedControl(ByVal p_name As String) As EmbeddedControl

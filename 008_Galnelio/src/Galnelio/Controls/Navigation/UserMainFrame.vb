@@ -139,6 +139,7 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(userDachZeichnung1, "userDachZeichnung1")
             Me.Controls.Add(userDachZeichnung1)
             Me.add("userDachZeichnung1", userDachZeichnung1)
+            menuUserDachzeichnung = New GUI.PVGenerator.UserMenuDachzeichnung()
 
             userAbfrageParameter1 = New GUI.Auslegung.UserAbfrageParameter
             setzeStandardWerte(userAbfrageParameter1, "userAbfrageParameter1")
