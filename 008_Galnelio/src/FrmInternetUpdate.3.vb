@@ -38,6 +38,16 @@ Partial Public Class FrmInternetUpdate
 
 	End Sub
 
+	''' <summary>Die Meldung der Worker (Text, Fehlernummer, Fehler vorhanden), wie addFehlermeldung.</summary>
+	Private Overloads Sub setStatus(ByVal p_meldung As String, ByVal p_FehlerNummer As Integer, ByVal p_setFehlervorhanden As Boolean)
+		addFehlermeldung(p_meldung, p_FehlerNummer, p_setFehlervorhanden)
+	End Sub
+
+	''' <summary>Die Meldung der Worker (Text, Fehlernummer, Fehler vorhanden), wie addFehlermeldung.</summary>
+	Private Sub WriteErrorLog(ByVal p_meldung As String, ByVal p_FehlerNummer As Integer, ByVal p_setFehlervorhanden As Boolean)
+		addFehlermeldung(p_meldung, p_FehlerNummer, p_setFehlervorhanden)
+	End Sub
+
 	''' <summary>
 	''' Runs on the UI thread and writes the pending message that worker code left through
 	''' addFehlermeldung.
