@@ -84,7 +84,7 @@ Partial Public Class FrmMain
         Catch ex As Exception
             ' Any failure during import ends here as a message box, so it never leaves the drop
             ' handler.
-            Helper.MsgBox.Show("Error 117604" & vbCrLf & ex.ToString)
+            ModMsgBox.MsgBox("Error 117604" & vbCrLf & ex.ToString)
         End Try
     End Sub
 
