@@ -249,6 +249,38 @@ Namespace Galnelio.Controls
             Me.TextKey = p_textKey
         End Sub
 
+        ''' <summary>Ob der Knopf bedient werden kann, wie Enabled.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Aktiv As Boolean
+            Get
+                Return Me.Enabled
+            End Get
+            Set(ByVal value As Boolean)
+                Me.Enabled = value
+            End Set
+        End Property
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Draggable As Boolean
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Flat As Boolean
+        <System.ComponentModel.Browsable(False)> _
+        Public Property NextControl As System.Windows.Forms.Control
+        <System.ComponentModel.Browsable(False)> _
+        Public Property PreviousControl As System.Windows.Forms.Control
+        <System.ComponentModel.Browsable(False)> _
+        Public Property RelatedControl As System.Windows.Forms.Control
+        ''' <summary>Der gezeigte Text, wie Text.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguageText As String
+            Get
+                Return Me.Text
+            End Get
+            Set(ByVal value As String)
+                Me.Text = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace
