@@ -1,4 +1,4 @@
-''' <summary>
+﻿''' <summary>
 ''' Designer-Teil: die Steuerelemente, die der Code dieser Oberfläche benutzt und die kein anderer Teil deklariert.
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
@@ -31,6 +31,7 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents LabelDachart As New Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelGestellsystem As New Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelReihenabstand As New Galnelio.Controls.LabelLanguage
+    Friend WithEvents NumReihenabstand As New System.Windows.Forms.NumericUpDown With {.Maximum = Decimal.MaxValue}
     Friend WithEvents labReihenverbinderHinweis As New Galnelio.Controls.LabelLanguage
     Friend WithEvents labVerbindungsblech As New Galnelio.Controls.LabelLanguage
     Friend WithEvents labVerbindungsblechAnzahl As New Galnelio.Controls.LabelLanguage
