@@ -84,6 +84,7 @@ Partial Class UserGestellsystem
     Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
     Friend WithEvents TextboxDescValueUnitConverterLanguage1 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
     Friend WithEvents txtReihenabstand As New Galnelio.Controls.TextBox
+    Friend WithEvents TextBoxHoehe As New Galnelio.Controls.TextBox
     Friend WithEvents TextBoxEinlagigWind As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class
 End Namespace
