@@ -19,6 +19,11 @@ Namespace PVscout.BaseGestellsystem
       Partial Public Class RallaTix
             Inherits Global.PVscout.Dachzeichnung.BaseGestellsystem
 
+            ''' <summary>Wie die anderen Hersteller: der Schlüssel des Herstellers geht an die Basis.</summary>
+            Public Sub New()
+                  MyBase.New(PVscout.Gestellsystem.Hersteller.rallatix.ToString())
+            End Sub
+
 #Region "Konstanten"
 
             Protected Const c_XML_GEWUENSCHTE_STANGENLAENGE_FUER_STUECKLISTEN_BERECHNUNG As String = "GewuenschteStangenLaengeFuerStuecklistenBerechnung_m"

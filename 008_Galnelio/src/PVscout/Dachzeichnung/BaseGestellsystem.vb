@@ -177,6 +177,15 @@ LBL_EXIT:
                 Return Me.m_GestellsystemherstellerKey
             End Get
         End Property
+        ''' <summary>
+        ''' Der Hersteller als Wert von PVscout.Gestellsystem.Hersteller: der Schlüssel, den jedes System
+        ''' seinem Konstruktor gibt, ist dessen Name (Hersteller.X.ToString()).
+        ''' </summary>
+        Public ReadOnly Property Hersteller As PVscout.Gestellsystem.Hersteller
+            Get
+                Return CType([Enum].Parse(GetType(PVscout.Gestellsystem.Hersteller), Me.GestellsystemherstellerKey), PVscout.Gestellsystem.Hersteller)
+            End Get
+        End Property
         Public ReadOnly Property GestellsystemHersteller() As String
             Get
                 ' The text depends on the current language, so it should not be stored or compared
