@@ -146,6 +146,20 @@ Namespace Zenlalio.Dachzeichnung.Controls
             End Get
         End Property
 
+        ''' <summary>Lage der Spalte und der Reihe des Moduls: seine Position (die Modulfelder setzen sie
+        ''' mit PositionX gleich, wenn sie gesonderte Bereiche vermerken).</summary>
+        Public ReadOnly Property SpaltenPosition As Single
+            Get
+                Return Me.PositionX
+            End Get
+        End Property
+
+        Public ReadOnly Property ReihenPosition As Single
+            Get
+                Return Me.PositionY
+            End Get
+        End Property
+
         Private m_Stutze As Galnelio.Dachzeichnung.Controls.Rail
         Public Property Stuetze() As Galnelio.Dachzeichnung.Controls.Rail
             Set(ByVal value As Galnelio.Dachzeichnung.Controls.Rail)
