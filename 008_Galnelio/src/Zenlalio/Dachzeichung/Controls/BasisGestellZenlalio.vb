@@ -160,6 +160,9 @@ Namespace Zenlalio.Dachzeichnung.Controls
             End Get
         End Property
 
+        ''' <summary>Der gesonderte Bereich (Eck, Rand, Stoer), in den das Modulfeld das Modul einträgt.</summary>
+        Public Property GesonderterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+
         Private m_Stutze As Galnelio.Dachzeichnung.Controls.Rail
         Public Property Stuetze() As Galnelio.Dachzeichnung.Controls.Rail
             Set(ByVal value As Galnelio.Dachzeichnung.Controls.Rail)
