@@ -163,6 +163,12 @@ Namespace Zenlalio.Dachzeichnung.Controls
         ''' <summary>Der gesonderte Bereich (Eck, Rand, Stoer), in den das Modulfeld das Modul einträgt.</summary>
         Public Property GesonderterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
 
+        ''' <summary>Ob p_pvm dieses Modul ist: dasselbe Objekt oder ein Modul an derselben Stelle (die
+        ''' Modulfelder suchen damit das Modul in ihrer Liste).</summary>
+        Public Function CheckSindGleich(ByVal p_pvm As PVModulTRICF) As Boolean
+            Return p_pvm IsNot Nothing AndAlso (p_pvm Is Me OrElse Me.PositionInMM = p_pvm.PositionInMM)
+        End Function
+
         Private m_Stutze As Galnelio.Dachzeichnung.Controls.Rail
         Public Property Stuetze() As Galnelio.Dachzeichnung.Controls.Rail
             Set(ByVal value As Galnelio.Dachzeichnung.Controls.Rail)
