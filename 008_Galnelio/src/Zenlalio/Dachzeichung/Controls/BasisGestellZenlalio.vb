@@ -146,6 +146,29 @@ Namespace Zenlalio.Dachzeichnung.Controls
             End Get
         End Property
 
+        ''' <summary>Lage der Spalte und der Reihe des Moduls: seine Position (die Modulfelder setzen sie
+        ''' mit PositionX gleich, wenn sie gesonderte Bereiche vermerken).</summary>
+        Public ReadOnly Property SpaltenPosition As Single
+            Get
+                Return Me.PositionX
+            End Get
+        End Property
+
+        Public ReadOnly Property ReihenPosition As Single
+            Get
+                Return Me.PositionY
+            End Get
+        End Property
+
+        ''' <summary>Der gesonderte Bereich (Eck, Rand, Stoer), in den das Modulfeld das Modul einträgt.</summary>
+        Public Property GesonderterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+
+        ''' <summary>Ob p_pvm dieses Modul ist: dasselbe Objekt oder ein Modul an derselben Stelle (die
+        ''' Modulfelder suchen damit das Modul in ihrer Liste).</summary>
+        Public Function CheckSindGleich(ByVal p_pvm As PVModulTRICF) As Boolean
+            Return p_pvm IsNot Nothing AndAlso (p_pvm Is Me OrElse Me.PositionInMM = p_pvm.PositionInMM)
+        End Function
+
         Private m_Stutze As Galnelio.Dachzeichnung.Controls.Rail
         Public Property Stuetze() As Galnelio.Dachzeichnung.Controls.Rail
             Set(ByVal value As Galnelio.Dachzeichnung.Controls.Rail)
