@@ -85,7 +85,7 @@ Namespace Renvotro.Modulfeld
                     ' Modules are matched by ID. Only the first drawing module with that ID is
                     ' updated, because the loop exits after the match.
                     If modul.ID = pvm.ID Then
-                        pvm.Reihe = modul.Reihe
+                        pvm.IndexReihe = modul.IndexReihe
                         ' Only the row number is copied onto the drawing's module. This assignment
                         ' replaces the loop variable, not the entry in ListePVModule.
                         pvm = modul

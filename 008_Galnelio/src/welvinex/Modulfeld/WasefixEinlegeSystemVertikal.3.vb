@@ -80,7 +80,7 @@ Namespace welvinex.Modulfeld
                                     ' overhang is 20: the rail X drops by 20 and its width grows
                                     ' by 20.
                                     Dim _dxo As Single = _modul.Top_cm - _dkkontrukt.Hoehe_in_cm
-                                    _modulschiene.Location = New PointF(_modulschiene.Location.X - _dxo, _modulschiene.Location.Y)
+                                    _modulschiene.positionInCM = New PointF(_modulschiene.positionInCM.X - _dxo, _modulschiene.positionInCM.Y)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxo, _modulschiene.RailSize.Height)
 
                                 Next
@@ -142,7 +142,7 @@ Namespace welvinex.Modulfeld
                                     ' This mirrors the upright case on the other axis: Y moves
                                     ' back by the overhang and the height grows by it.
                                     Dim _dxl As Single = _modul.Left_cm - _dkkontrukt.FirstPoint.X
-                                    _modulschiene.Location = New PointF(_modulschiene.Location.X, _modulschiene.Location.Y - _dxl)
+                                    _modulschiene.positionInCM = New PointF(_modulschiene.positionInCM.X, _modulschiene.positionInCM.Y - _dxl)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxl)
 
                                 Next
