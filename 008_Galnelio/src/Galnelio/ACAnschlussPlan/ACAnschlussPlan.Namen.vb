@@ -170,6 +170,40 @@ Partial Public Class ACAnschlussPlan
         Return getLeistungVonPhaseDrei_W()
     End Function
 
+    ' Die Namen, unter denen der Ausdruck des AC-Plans (PrintRangeACPlan) den Plan liest.
+    Public ReadOnly Property LeistungPhaseL1 As Decimal
+        Get
+            Return getLeistungVonPhaseEins_W()
+        End Get
+    End Property
+
+    Public ReadOnly Property LeistungPhaseL2 As Decimal
+        Get
+            Return getLeistungVonPhaseZwei_W()
+        End Get
+    End Property
+
+    Public ReadOnly Property LeistungPhaseL3 As Decimal
+        Get
+            Return getLeistungVonPhaseDrei_W()
+        End Get
+    End Property
+
+    ''' <summary>Alle Wechselrichter des Plans.</summary>
+    Public ReadOnly Property AlleWechselrichter As ItemWechselrichter()
+        Get
+            If m_arrACAnschlussplanWechselrichterItem Is Nothing Then Return New ItemWechselrichter() {}
+            Return m_arrACAnschlussplanWechselrichterItem.ToArray()
+        End Get
+    End Property
+
+    ''' <summary>Die Zahl der angelegten Unterverteilungen.</summary>
+    Public ReadOnly Property AnzahlUnterverteiler As Integer
+        Get
+            Return AnzahlUnterverteilungen
+        End Get
+    End Property
+
 End Class
 
 End Namespace

@@ -49,6 +49,12 @@ Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
             End Get
         End Property
 
+        Public ReadOnly Property DachNummer As Integer
+            Get
+                Return DachID
+            End Get
+        End Property
+
         Public ReadOnly Property DID As Integer
             Get
                 Return OriginaleDachID
