@@ -187,7 +187,7 @@ Partial Public Class Verschaltung
 
             ' Class k is scaled as (k + 1) / 1000 of STC power. Example: 20 · 250 W in class 499
             ' gives 5000 · 0.5 = 2500 W.
-            EnergieAngebot = CDec(CDbl(iAnzahlModule * Me.PvModul.PmppStc_W) * ((EinstrahlungsKlasse + 1) / 1000))
+            EnergieAngebot = CDec(CDbl(iAnzahlModule * Me.PvModul.Pmpp_W) * ((EinstrahlungsKlasse + 1) / 1000))
 
             If EnergieAngebot < Me.Wechselrichter.Einschaltleistung_W Then
                 EnergieAngebot = Decimal.Zero

@@ -152,7 +152,7 @@ Namespace GUI.Auslegung
             ' Storage rule: the inverter is a storage inverter or lists combinable PV storage.
             ' Without storage in the project, the maker chooser and the apply button are locked.
             ' The message shows either way.
-            If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Length > 0) Then
+            If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Count > 0) Then
                 If Not ModPVscout.SpeicherVorhanden() Then
                     tmp_ComboBoxWR_Hersteller.Enabled = False
                     Me.btnUebernehmen.Enabled = False
@@ -199,7 +199,7 @@ Namespace GUI.Auslegung
             End If
             ' Same storage rule as for the maker combo, but here only the chooser is locked. The
             ' apply button and the message are left to the maker combo.
-            If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Length > 0) Then
+            If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Count > 0) Then
                 If Not ModPVscout.SpeicherVorhanden() Then
                     tmp_ComboBoxWR_Type.Enabled = False
                 End If

@@ -55,6 +55,10 @@ Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
             End Get
         End Property
 
+        Public Function getDachID() As Integer
+            Return DachID
+        End Function
+
         Public ReadOnly Property DID As Integer
             Get
                 Return OriginaleDachID
