@@ -245,13 +245,13 @@ Namespace GUI.Auslegung
                     ' The number is shown one-based, so index 0 appears as 1.
                     If p_MitNr Then Result &= (p_mAktuelleGewählterVerschaltungsIndex + 1) & " - "
                     Result &= DirectCast(ListView_Verschaltung.Items(p_mAktuelleGewählterVerschaltungsIndex).Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Wechselrichtertype & " - "
-                    Result &= DirectCast(ListView_Verschaltung.Items(p_mAktuelleGewählterVerschaltungsIndex).Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Anschlusstyp & " - "
+                    Result &= DirectCast(ListView_Verschaltung.Items(p_mAktuelleGewählterVerschaltungsIndex).Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Anschlusstyp.ToString() & " - "
                     Result &= DirectCast(ListView_Verschaltung.Items(p_mAktuelleGewählterVerschaltungsIndex).Tag, Galnelio.Auslegung.Verschaltung).getLVText
                 Else
                     If p_MitNr Then Result = CT("Ccm.Text.Fehler") & ": "
                     If p_MitNr Then Result &= (p_mAktuelleGewählterVerschaltungsIndex + 1) & " - "
                     Result &= DirectCast(p_LVItem.Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Wechselrichtertype & " - "
-                    Result &= DirectCast(p_LVItem.Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Anschlusstyp & " - "
+                    Result &= DirectCast(p_LVItem.Tag, Galnelio.Auslegung.Verschaltung).Wechselrichter.Anschlusstyp.ToString() & " - "
                     Result &= DirectCast(p_LVItem.Tag, Galnelio.Auslegung.Verschaltung).getLVText
                 End If
 

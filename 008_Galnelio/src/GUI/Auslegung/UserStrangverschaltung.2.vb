@@ -191,6 +191,11 @@ Namespace GUI.Auslegung
 
         End Sub
 
+        ' Das Hauptfenster verkleinert die Ansicht der Strangverschaltung über diesen Namen (FrmMain.22).
+        Public Sub ZoomOut(ByVal sender As Object, ByVal e As System.EventArgs)
+            Roof1_zoomOut_Roof(sender, e)
+        End Sub
+
 #End Region
 
 #Region "Dachzeichung Events"

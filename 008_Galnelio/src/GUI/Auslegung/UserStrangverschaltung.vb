@@ -12,6 +12,8 @@ Partial Public Class UserStrangverschaltung
     Implements IReloadable
 
     Public WithEvents Roof1 As Galnelio.Dachzeichnung.UserRoofComplete
+    ' Gesetzt, solange die Seite aktiv ist (setAktiv/setDeaktiv).
+    Private IsAktiv As Boolean
 
 #Region " reloadMe "
     Public Sub ReloadMe() Implements IReloadable.ReloadMe
