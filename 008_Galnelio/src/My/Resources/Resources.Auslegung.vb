@@ -4,7 +4,8 @@ Option Explicit On
 Namespace My.Resources
 
     ''' <summary>
-    ''' Die Bilder der kleinen Blätter-Schaltflächen der Auslegungsseite (normal und unter der Maus);
+    ''' Die Bilder der kleinen Blätter-Schaltflächen der Auslegungsseite (normal und unter der Maus),
+    ''' des Diagramm-Knopfs der Alternativen und des Jahresschatten-Menüpunkts der Strangverschaltung;
     ''' Platzhalter, wie alle Bilder, die hier fehlen.
     ''' </summary>
     Partial Friend Module Resources
@@ -30,6 +31,24 @@ Namespace My.Resources
         Friend ReadOnly Property ButtonKleinHover() As System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("ButtonKleinHover", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property DiagrammKreis() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("DiagrammKreis", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property DiagrammKreisMouseOver() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("DiagrammKreisMouseOver", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Jahresschatten() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Jahresschatten", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
 
