@@ -152,10 +152,10 @@ Partial Public Class UserAuslegung
 
                 ' Both enabling branches do the same thing. The economic view is on whenever
                 ' mit_HT_ST is set and the load profile name is not Gebäude.
-                If (g_projekt.mit_HT_ST) AndAlso (Galnelio.Berechnung.Elektrik.ModAllgemein.Lastgangtyp.EnumToString(g_projekt.LastgangTyp) <> Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gebäude.ToString) AndAlso (g_projekt.isBodenanlage) AndAlso (g_projekt.getOptionsErtragsberechnung IsNot Nothing) AndAlso (g_projekt.getOptionsErtragsberechnung.isEEGKonform) Then
+                If (g_projekt.mit_HT_ST) AndAlso (g_projekt.LastgangTyp <> Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gebäude.ToString) AndAlso (g_projekt.isBodenanlage) AndAlso (g_projekt.getOptionsErtragsberechnung IsNot Nothing) AndAlso (g_projekt.getOptionsErtragsberechnung.isEEGKonform) Then
                     Me.setWirtschaftlichkeitEeg(True)
                     Me.setWirtschaftlichkeitEegKonform(True, False)
-                ElseIf (g_projekt.mit_HT_ST) AndAlso (Galnelio.Berechnung.Elektrik.ModAllgemein.Lastgangtyp.EnumToString(g_projekt.LastgangTyp) <> Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gebäude.ToString) Then
+                ElseIf (g_projekt.mit_HT_ST) AndAlso (g_projekt.LastgangTyp <> Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gebäude.ToString) Then
                     Me.setWirtschaftlichkeitEeg(True)
                     Me.setWirtschaftlichkeitEegKonform(True, False)
                 Else
