@@ -33,7 +33,7 @@ Partial Public Class UserACAnschlussplan
         Next
         Dim selectedIndex As Integer = DirectCast(sender, Galnelio.Controls.ComboBox).SelectedIndex
         RaiseEvent SetWRaufUV(sender, unterverteilungID, selectedIndex, listViewSubItem)
-        Me.aktualisiereUnterverteilungen(sender)
+        Me.setSpannungsabfallFuerAlleFelder_UV(sender)
         ' The lock is released only after the event and the refresh have finished, so changes they
         ' cause are ignored.
         Me.m_LockCbChange = False
@@ -45,7 +45,7 @@ Partial Public Class UserACAnschlussplan
             Return
         End If
         RaiseEvent KabelmaterialWR_Changed(sender, DirectCast(Me.comboKabelmaterialAbWr.SelectedItem, Galnelio.Typ.Kabelmaterial))
-        Me.aktualisiereWechselrichter(sender)
+        Me.setSpannungsabfallFuerAlleFelder_WR(sender)
     End Sub
 
     'Kabelverlegeart Set WR->UV
@@ -164,7 +164,7 @@ Partial Public Class UserACAnschlussplan
     Private Sub comboKabelmaterialAbUV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If (Not Me.m_lookSchreibeWerte) Then
             RaiseEvent KabelmaterialUV_Changed(sender, DirectCast(Me.comboKabelmaterialAbUV.SelectedItem, Galnelio.Typ.Kabelmaterial))
-            Me.aktualisiereUnterverteilungen(sender)
+            Me.setSpannungsabfallFuerAlleFelder_UV(sender)
         End If
     End Sub
 
