@@ -49,6 +49,16 @@ Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
             End Get
         End Property
 
+        Public ReadOnly Property DachNummer As Integer
+            Get
+                Return DachID
+            End Get
+        End Property
+
+        Public Function getDachID() As Integer
+            Return DachID
+        End Function
+
         Public ReadOnly Property DID As Integer
             Get
                 Return OriginaleDachID
