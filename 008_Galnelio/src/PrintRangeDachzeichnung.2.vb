@@ -196,7 +196,7 @@ Partial Public Class PrintRangeDachzeichnung
         If m_DDZ Is Nothing Then Return False
         ' The check is skipped only when both width and height are zero. A single zero dimension
         ' still passes on to the module field check.
-        If m_DDZ.Breite = 0 AndAlso m_DDZ.Hoehe = 0 Then Return False
+        If m_DDZ.Breite = 0 AndAlso m_DDZ.Tiefe = 0 Then Return False
 
         If m_DDZ.Modulfelder IsNot Nothing Then
             If m_DDZ.Modulfelder.GetLength(0) > 0 Then
@@ -221,7 +221,7 @@ Partial Public Class PrintRangeDachzeichnung
 
     Private Function allow_BemassungAbsolutAusserhalb() As Boolean
         If m_DDZ Is Nothing Then Return False
-        If m_DDZ.Breite = 0 AndAlso m_DDZ.Hoehe = 0 Then Return False
+        If m_DDZ.Breite = 0 AndAlso m_DDZ.Tiefe = 0 Then Return False
 
         If m_DDZ.Modulfelder IsNot Nothing Then
             If m_DDZ.Modulfelder.GetLength(0) > 0 Then
@@ -233,7 +233,7 @@ Partial Public Class PrintRangeDachzeichnung
 
     Private Function allow_BemassungRelativAusserhalb() As Boolean
         If m_DDZ Is Nothing Then Return False
-        If m_DDZ.Breite = 0 AndAlso m_DDZ.Hoehe = 0 Then Return False
+        If m_DDZ.Breite = 0 AndAlso m_DDZ.Tiefe = 0 Then Return False
 
         If m_DDZ.Modulfelder IsNot Nothing Then
             If m_DDZ.Modulfelder.GetLength(0) > 0 Then
@@ -247,7 +247,7 @@ Partial Public Class PrintRangeDachzeichnung
         ' This page does not need module fields. Only the AluGrid100 mount, tested by type rather
         ' than by ID, excludes it.
         If m_DDZ Is Nothing Then Return False
-        If m_DDZ.Breite = 0 AndAlso m_DDZ.Hoehe = 0 Then Return False
+        If m_DDZ.Breite = 0 AndAlso m_DDZ.Tiefe = 0 Then Return False
 
         If TypeOf m_DDZ.Gestell Is Global.PVscout.Gestellsystem.Calnovia.AluGrid100 Then
             Return False

@@ -345,7 +345,7 @@ Partial Public Class PrintRangeACPlan
 
         If Not m_Projekt.Wechselrichterliste(p_indexwr) Is Nothing Then
 
-            If m_Projekt.Wechselrichterliste(p_indexwr).Anschlusswerte.Phasenanzahl = 3 Then
+            If m_Projekt.Wechselrichterliste(p_indexwr).Wechselrichter.AnzahlPhasen = 3 Then
                 ReDim lx_Text(4)
                 lx_Text(0) = Me.PrintEngine.getText("WR") 'WR als text in string array wird wechselrichter
                 lx_Text(1) = CStr(p_Sicherungsnummer + 1)
@@ -353,7 +353,7 @@ Partial Public Class PrintRangeACPlan
                 lx_Text(3) = CStr(m_Projekt.Wechselrichterliste(p_indexwr).Strangzahl)
                 lx_Text(4) = My.Resources.Language_Resources.Stringangeschlossen
                 lx_Sicherungsgroesse = String.Concat(lx_Text)
-            ElseIf m_Projekt.Wechselrichterliste(p_indexwr).Anschlusswerte.Phasenanzahl = 2 Then
+            ElseIf m_Projekt.Wechselrichterliste(p_indexwr).Wechselrichter.AnzahlPhasen = 2 Then
                 ReDim lx_Text(4)
                 lx_Text(0) = Me.PrintEngine.getText("WR")
                 lx_Text(1) = CStr(p_Sicherungsnummer + 1)

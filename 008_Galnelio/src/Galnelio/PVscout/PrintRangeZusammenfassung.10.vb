@@ -33,7 +33,7 @@ Namespace Galnelio.PVscout
                 ' Hersteller
                 p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57220), Me.m_fontsKey, Me.m_Kombination.PVSpeicher.Hersteller, addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
                 ' Typ
-                p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57252), Me.m_fontsKey, Me.m_Kombination.PVSpeicher.Typ, addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57252), Me.m_fontsKey, Me.m_Kombination.PVSpeicher.Typbezeichnung, addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
 
                 ' With no matching inverter, phases are taken from the storage data below.
                 WR_PV = Nothing
@@ -74,7 +74,7 @@ Namespace Galnelio.PVscout
                     p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57404) & ":", Me.m_fontsKey, CStr(IIf(WR_PV.Phasen > 0, WR_PV.Phasen, 1)), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
                 Else
                     p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57350) & ":", Me.m_fontsKey, CStr(IIf(Me.m_Kombination.PVSpeicher.Dreiphasig, Galnelio.Sprache.Sprache.getText(51600), Galnelio.Sprache.Sprache.getText(51608))), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
-                    p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57404) & ":", Me.m_fontsKey, CStr(Me.m_Kombination.PVSpeicher.Phasen), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
+                    p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57404) & ":", Me.m_fontsKey, CStr(IIf(Me.m_Kombination.PVSpeicher.Dreiphasig, 3, 1)), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
                 End If
 
                 ' Gesamtkapazität
@@ -88,7 +88,7 @@ Namespace Galnelio.PVscout
                 p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57570) & ":", Me.m_fontsKey, Me.m_Kombination.PVSpeicher.Zyklen.ToString("0"), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
 
                 ' Nutzbarer Anteil der Kapazität in Prozent
-                p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57624) & ":", Me.m_fontsKey, Math.Round(Me.m_Kombination.PVSpeicher.NutzbareKapazitaet / Me.m_Kombination.PVSpeicher.Kapazitaet * 100).ToString("0") & Galnelio.Sprache.Sprache.getText(33074), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57624) & ":", Me.m_fontsKey, Math.Round(Me.m_Kombination.PVSpeicher.Nutzkapazitaet / Me.m_Kombination.PVSpeicher.Kapazitaet * 100).ToString("0") & Galnelio.Sprache.Sprache.getText(33074), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
 
                 ' Speicherverhältnis, außerhalb des Bereichs markiert
                 If IstEigenverbrauchBerechnet() AndAlso IstSpeicherDimensioniert() AndAlso ZeigeSpeicherverhaeltnis() Then

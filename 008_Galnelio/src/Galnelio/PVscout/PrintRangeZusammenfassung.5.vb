@@ -123,18 +123,18 @@ Partial Public Class PrintRangeZusammenfassung
                 ' next page.
                 m_AktuellerBlitzschutzIndex += 1
 
-                If m_DDZ(blitzschutzindex).AeussererBlitzschutz OrElse m_DDZ(blitzschutzindex).InnererBlitzschutz Then
+                If m_DDZ(blitzschutzindex).BlitzschutzVorhanden OrElse m_DDZ(blitzschutzindex).UessTyp2 Then
 
                     hoehe = PrintEngine.doPrintHeadlineSub(True, p_printingArea, PrintEngine.getText(Language.Roof) & text)
                     p_printingArea = verschiebeBereich(p_printingArea, 0, CSng(hoehe))
 
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ExternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ExternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).BlitzschutzVorhanden, Language.Yes, Language.No))), breite, "", 0, False)
 
-                    If m_DDZ(blitzschutzindex).AeussererBlitzschutz Then
-                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.InternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
+                    If m_DDZ(blitzschutzindex).BlitzschutzVorhanden Then
+                        p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.InternalLightningProtection), CStr(PrintEngine.getText(IIf(m_DDZ(blitzschutzindex).UessTyp2, Language.Required, Language.NotRequired))), breite, "", 0, False)
                     End If
 
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.SeparationDistance), CStr(PrintEngine.getText(IIf(Not m_DDZ(blitzschutzindex).AeussererBlitzschutz AndAlso m_DDZ(blitzschutzindex).InnererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.SeparationDistance), CStr(PrintEngine.getText(IIf(Not m_DDZ(blitzschutzindex).BlitzschutzVorhanden AndAlso m_DDZ(blitzschutzindex).UessTyp2, Language.Yes, Language.No))), breite, "", 0, False)
 
                     blitzschutzGedruckt = True
 
