@@ -218,5 +218,33 @@ Partial Public Class PrintRangeDachzeichnung
 
 #End Region
 
+#Region "Dachzeichnung Befestigungspunkte"
+
+    ' Die Seite des Dachhakenrasters: jeder Befestigungspunkt der Dachzeichnung (ListeBefestigungspunkte)
+    ' wird mit seinen Eckpunkten in Metern schwarz gefüllt auf das Dach gezeichnet.
+    Private Sub drucke_Dachzeichnung_Befestigungspunkte(ByVal p_ursprung As System.Drawing.PointF, ByVal p_arrDachpunkte() As System.Drawing.PointF, ByVal p_faktor As Single, ByVal p_ddz As Global.PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim objListePunkte As New List(Of Drawing.Drawing2D.GraphicsPath)
+        Dim objListeTexte As New List(Of String)
+        Dim arrTypen As New List(Of Galnelio.Dachzeichnung.enumDisturbObjektType)
+        Dim objPath As Drawing.Drawing2D.GraphicsPath
+
+        If p_ddz Is Nothing OrElse p_ddz.ListeBefestigungspunkte Is Nothing Then Exit Sub
+
+        For Each punkt As Galnelio.Dachzeichnung.Data.RafterPoint In p_ddz.ListeBefestigungspunkte
+            If punkt Is Nothing OrElse punkt.ListeEckpunkteVonLinksUnten_m Is Nothing OrElse punkt.ListeEckpunkteVonLinksUnten_m.Count < 3 Then Continue For
+            objPath = New Drawing.Drawing2D.GraphicsPath
+            objPath.AddPolygon(punkt.ListeEckpunkteVonLinksUnten_m.ToArray())
+            objListePunkte.Add(objPath)
+            objListeTexte.Add("")
+            arrTypen.Add(Galnelio.Dachzeichnung.enumDisturbObjektType.Allgemein)
+        Next
+
+        If objListePunkte.Count > 0 Then
+            drucke_Dachzeichnung_Items_Spezial(p_ursprung, p_arrDachpunkte, objListePunkte.ToArray, objListeTexte, arrTypen, Nothing, Brushes.Black, Me.m_penSchieneRand, p_faktor, False, False, BemassungsArtenDachzeichnung.Keine, Nothing, Nothing, Nothing)
+        End If
+    End Sub
+
+#End Region
+
 End Class
 End Namespace
