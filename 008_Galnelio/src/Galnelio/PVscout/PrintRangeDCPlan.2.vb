@@ -388,14 +388,14 @@ Partial Public Class PrintRangeDCPlan
                 ''' If more than one string collect all text before return
 
                 ''' select distinct number of modules in every string
-                For Each anschlussklemme As Anschlussklemme.Data In m_Verschaltung.ArrAnschlussklemmen.getAnschlussklemmen
+                For Each anschlussklemme As Global.Datentypen.Anschlussklemme In m_Verschaltung.ArrAnschlussklemmen.getAnschlussklemmen
                     If anschlussklemme.InterneVerschaltungsIndex = p_InterneVerschaltungIndex Then
                         If anschlussklemme IsNot Nothing Then
                             ' The product excludes terminals that have zero modules per string or
                             ' zero strings.
-                            If anschlussklemme.AnzModuleProString * anschlussklemme.AnzStrings > 0 Then
+                            If anschlussklemme.AnzahlModuleProString * anschlussklemme.AnzahlStrings > 0 Then
                                 ''' Anzahl Module pro String
-                                intModulAnzahl = anschlussklemme.AnzModuleProString
+                                intModulAnzahl = anschlussklemme.AnzahlModuleProString
                                 ' This collects distinct modules-per-string values in first-seen
                                 ' order. Terminals with 10, 12 and 10 modules give [10, 12].
                                 If lstAnz.Count = 0 Then
@@ -419,11 +419,11 @@ Partial Public Class PrintRangeDCPlan
                         ' This sums the strings for each distinct count. Terminals (10 modules, 2
                         ' strings), (12, 1) and (10, 1) give "3 strings with 10 modules" and "1
                         ' string with 12 modules".
-                        For Each anschlussklemme As Anschlussklemme.Data In m_Verschaltung.ArrAnschlussklemmen.getAnschlussklemmen
+                        For Each anschlussklemme As Global.Datentypen.Anschlussklemme In m_Verschaltung.ArrAnschlussklemmen.getAnschlussklemmen
                             If anschlussklemme.InterneVerschaltungsIndex = p_InterneVerschaltungIndex Then
                                 If anschlussklemme IsNot Nothing Then
-                                    If anschlussklemme.AnzModuleProString = num Then
-                                        intModuleTemp += anschlussklemme.AnzStrings
+                                    If anschlussklemme.AnzahlModuleProString = num Then
+                                        intModuleTemp += anschlussklemme.AnzahlStrings
                                     End If
                                 End If
                             End If

@@ -67,7 +67,7 @@ Partial Public Class PrintRangeDCPlan
 
         'Anzahl Y-Stränge
         zaehlerYSS = 0
-        For Each klemme As Anschlussklemme.Data In CType(p_Verschaltung.Anschlussklemmen.ToArray, Anschlussklemme.Data())
+        For Each klemme As Global.Datentypen.Anschlussklemme In p_Verschaltung.Anschlussklemmen.ToArray
             If klemme.AnzahlStraenge > 0 Then
                 zaehlerYSS += 1
             End If
@@ -124,7 +124,7 @@ Partial Public Class PrintRangeDCPlan
                 Exit For
             Next
         Else
-            For Each klemme As Anschlussklemme.Data In CType(p_Verschaltung.Anschlussklemmen.ToArray, Anschlussklemme.Data())
+            For Each klemme As Global.Datentypen.Anschlussklemme In p_Verschaltung.Anschlussklemmen.ToArray
                 If klemme Is Nothing Then Continue For
                 If klemme.Anzahl * klemme.AnzahlStraenge = 0 Then Continue For
                 AnzStraengeProKlemme.Add(klemme.AnzahlStraenge)
