@@ -66,9 +66,9 @@ Partial Public Class PrintRangeACPlan
 
         Try
 
-            ' An element that is not a Wechselrichter makes the cast throw. Control then goes to
-            ' the Catch below and no part of the box is drawn.
-            wr = CType(m_Projekt.ACPlan.m_arrACAnschlussplanWechselrichterItem(p_indexAktuelleWR), Artikel.Wechselrichter)
+            ' The inverter of the AC plan's item; an index outside the list throws, and control then
+            ' goes to the Catch below, so no part of the box is drawn.
+            wr = m_Projekt.ACPlan.m_arrACAnschlussplanWechselrichterItem(p_indexAktuelleWR).Wechselrichter
 
             If wr IsNot Nothing Then
 
@@ -265,13 +265,13 @@ Partial Public Class PrintRangeACPlan
         Dim anzahl As Int32
 
         anzahl = 0
-        If m_Projekt.ACPlan.LeistungPhaseL1 > 0D Then
+        If m_Projekt.ACPlan.LeistungL1_W > 0D Then
             anzahl += 1
         End If
-        If m_Projekt.ACPlan.LeistungPhaseL2 > 0D Then
+        If m_Projekt.ACPlan.LeistungL2_W > 0D Then
             anzahl += 1
         End If
-        If m_Projekt.ACPlan.LeistungPhaseL3 > 0D Then
+        If m_Projekt.ACPlan.LeistungL3_W > 0D Then
             anzahl += 1
         End If
 

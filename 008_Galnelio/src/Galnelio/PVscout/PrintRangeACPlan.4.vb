@@ -42,7 +42,7 @@ Partial Public Class PrintRangeACPlan
         ' The cast throws InvalidCastException if AnschlussPlan is not an ACAnschlussPlan.
         l_listeUV = CType(m_Projekt.AnschlussPlan, ACAnschlussPlan.ACAnschlussPlan).m_arrACAnschlussplanUnterverteilungItem
         If Not l_listeUV Is Nothing Then
-            l_anzahl = m_Projekt.AnschlussPlan.AnzahlUnterverteiler
+            l_anzahl = m_Projekt.AnschlussPlan.AnzahlUnterverteilungen
             l_anzahlVerbindungen = m_Projekt.AnschlussPlan.AnzahlVerbindungen
 
             ' With no boards, only the table header above is printed.
@@ -51,9 +51,9 @@ Partial Public Class PrintRangeACPlan
                     ' Each item is printed once for every entry in Unterverteilungen equal to its
                     ' TypIndex. With no match it is skipped, and with duplicate entries its block
                     ' repeats.
-                    For l_Schleife = 0 To m_Projekt.AnschlussPlan.Unterverteilungen.Length - 1
+                    For l_Schleife = 0 To m_Projekt.AnschlussPlan.getUnterverteilungen().Length - 1
                         'Vergleiche den Typ mit dem indizierten Array
-                        If m_Projekt.AnschlussPlan.Unterverteilungen(l_Schleife) = l_listeUV(l_i).TypIndex Then
+                        If m_Projekt.AnschlussPlan.getUnterverteilungen()(l_Schleife) = l_listeUV(l_i).TypIndex Then
 
                             'Type erkannt -> Ausgabe
                             druckeText(PrintEngine.getText("") & "" & CStr(l_i + 1) & "" & l_beschriftung & "" & CStr(l_listeUV(l_i).TypIndex + 1) & "" & PrintEngine.getText("") & "", m_fontArial10Bold, Brushes.Black, l_x_posBeschriftung, m_CursorY, l_x_posVerbindung, l_zeilenhoehe, Alignment.LinksMitte, True)
