@@ -55,7 +55,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Asset)
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
-					.Add(modulverteiler.ID.ToString("G"))
+					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Anzahl.ToString("G"))
 				End With
 
@@ -80,7 +80,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Asset)
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
-					.Add(modulverteiler.ID.ToString("G"))
+					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Anzahl.ToString("G"))
 				End With
 
@@ -105,7 +105,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Asset)
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
-					.Add(modulverteiler.ID.ToString("G"))
+					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Anzahl.ToString("G"))
 				End With
 

@@ -109,6 +109,35 @@ Partial Public Class FrmModulverteiler
         Return istOK
     End Function
 
+    ''' <summary>
+    ''' True, wenn ein anderer Modulverteiler der Benutzerliste dieselbe Bezeichnung trägt
+    ''' (die Kopie wird dann umbenannt, bis sie eindeutig ist).
+    ''' </summary>
+    Private Function existiertModulverteilerName(ByVal p_Modulverteiler As Modulverteiler) As Boolean
+        If m_ModulverteilerListBenutzer Is Nothing Then Return False
+        For Each tmpModulverteiler As Modulverteiler In m_ModulverteilerListBenutzer
+            If tmpModulverteiler IsNot p_Modulverteiler AndAlso String.Equals(tmpModulverteiler.Bezeichnung.ToString(), p_Modulverteiler.Bezeichnung.ToString()) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>True, wenn ein anderer Modulverteiler der Benutzerliste dieselbe ID hat.</summary>
+    Private Function existiertModulverteilerId(ByVal p_Modulverteiler As Modulverteiler) As Boolean
+        If m_ModulverteilerListBenutzer Is Nothing Then Return False
+        For Each tmpModulverteiler As Modulverteiler In m_ModulverteilerListBenutzer
+            If tmpModulverteiler IsNot p_Modulverteiler AndAlso tmpModulverteiler.ID = p_Modulverteiler.ID Then Return True
+        Next
+        Return False
+    End Function
+
+    Private Function modulverteilerBezeichnungExistiert(ByVal p_Modulverteiler As Modulverteiler) As Boolean
+        Return existiertModulverteilerName(p_Modulverteiler)
+    End Function
+
+    Private Function modulverteilerExistiert(ByVal p_Modulverteiler As Modulverteiler) As Boolean
+        Return existiertModulverteilerId(p_Modulverteiler)
+    End Function
+
 #End Region
 
 #End Region

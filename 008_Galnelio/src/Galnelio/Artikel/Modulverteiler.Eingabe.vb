@@ -92,6 +92,12 @@ Namespace Galnelio.Artikel
             Me.Artikelnummer = p_Artikelnummer
         End Sub
 
+        ''' <summary>Kennung des Modulverteilers in der Benutzerdatenbank (der Dialog vergibt bei einer Kopie eine neue).</summary>
+        Public Property ID As Guid
+
+        ''' <summary>Herkunftskennung; Standardartikel tragen "[MelvaTo]" und lassen sich nicht importieren.</summary>
+        Public Property Kennung As String = String.Empty
+
         ''' <summary>Name des Modulverteilers (der Text der ersten Beschreibung), wie PVModul.Name.</summary>
         Public ReadOnly Property Name As String
             Get
