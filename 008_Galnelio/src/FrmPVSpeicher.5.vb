@@ -44,10 +44,10 @@ Partial Public Class FrmPVSpeicher
                     'Neuer PV-Speicher
                     If Not Me.testeObPVSpeicherSchonVorhandenIst(currentPVSpeicher) Then
 
-                        ' Only entries accepted by istNeuerPVSpeicher get a fresh UID; others keep
-                        ' the UID that createPVSpeicher gave them.
+                        ' Only entries accepted by istNeuerPVSpeicher get a fresh ID; others keep
+                        ' the ID that createPVSpeicher gave them.
                         If Me.istNeuerPVSpeicher(currentPVSpeicher) Then
-                            currentPVSpeicher.UID = Guid.NewGuid()
+                            currentPVSpeicher.ID = Guid.NewGuid()
                         End If
 
                         Me.m_PVSpeicherListBenutzer.Add(currentPVSpeicher)

@@ -30,6 +30,8 @@ Namespace Galnelio.Artikel
                 Stringueberwachung = p_Modulverteiler.Stringueberwachung
                 MaxI = p_Modulverteiler.MaxI
                 MaxIAnschluss = p_Modulverteiler.MaxIAnschluss
+                ID = p_Modulverteiler.ID
+                Kennung = p_Modulverteiler.Kennung
             End If
         End Sub
 

@@ -67,6 +67,14 @@ Namespace Galnelio.Artikel
                 Erstellungsdatum = p_PvSpeicher.Erstellungsdatum
                 ID = p_PvSpeicher.ID
                 AnzahlBatteriemodule = p_PvSpeicher.AnzahlBatteriemodule
+                Kennung = p_PvSpeicher.Kennung
+                Notiz = p_PvSpeicher.Notiz
+                Freitext = p_PvSpeicher.Freitext
+                AnzahlZellen = p_PvSpeicher.AnzahlZellen
+                Schreibschutz = p_PvSpeicher.Schreibschutz
+                Freigabe = p_PvSpeicher.Freigabe
+                PvLadung = p_PvSpeicher.PvLadung
+                Stromwertentscheidung = p_PvSpeicher.Stromwertentscheidung
                 kopiereImportwerte(p_PvSpeicher)
             End If
         End Sub
@@ -286,6 +294,18 @@ Namespace Galnelio.Artikel
 
         ''' <summary>Anzahl der Batteriemodule, aus denen der Speicher besteht.</summary>
         Public Property AnzahlBatteriemodule As Integer
+
+        ''' <summary>Herkunftskennung des Speichers (der Import weist Standardartikel daran ab).</summary>
+        Public Property Kennung As String = String.Empty
+
+        ' Die Werte der Speichermaske (FrmPVSpeicher), wie der Dialog sie anzeigt.
+        Public Property Notiz As String = String.Empty
+        Public Property Freitext As String = String.Empty
+        Public Property AnzahlZellen As Integer
+        Public Property Schreibschutz As Boolean
+        Public Property Freigabe As Boolean
+        Public Property PvLadung As Boolean
+        Public Property Stromwertentscheidung As Boolean
 
         Public Function getAnzahlModule() As Integer
             Return AnzahlBatteriemodule
