@@ -136,24 +136,24 @@ Partial Public Class FrmPVModule
 
         If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
 
-            LanguageMessages.showProgressBar(Me)
+            FrmMain.Instance.showWaitCursor()
 
             Dim fstr As FileStream = Nothing
             Try
                 Serialisation(Of List(Of PVModul)).startSerialize(dialog.FileName, export, enumSerialisationType.XML, False)
             Catch ex As Exception
-                LanguageMessages.hideProgressBar(Me)
+                FrmMain.Instance.hideWaitCursor()
             Finally
                 ' Runs on both success and failure, so the progress bar is always hidden after a
                 ' save attempt.
-                LanguageMessages.hideProgressBar(Me)
+                FrmMain.Instance.hideWaitCursor()
                 If fstr IsNot Nothing Then
                     fstr.Close()
                 End If
             End Try
 
         Else
-            LanguageMessages.hideProgressBar(Me)
+            FrmMain.Instance.hideWaitCursor()
         End If
 
     End Sub
@@ -174,22 +174,22 @@ Partial Public Class FrmPVModule
         dialog.Title = m_toString(75630)
         If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
 
-            LanguageMessages.showProgressBar(Me)
+            FrmMain.Instance.showWaitCursor()
 
             Dim fstr As FileStream = Nothing
             Try
                 Serialisation(Of List(Of PVModul)).startDeSerialize(dialog.FileName, import, enumSerialisationType.XML, False)
             Catch ex As Exception
-                LanguageMessages.hideProgressBar(Me)
+                FrmMain.Instance.hideWaitCursor()
             Finally
-                LanguageMessages.hideProgressBar(Me)
+                FrmMain.Instance.hideWaitCursor()
                 If fstr IsNot Nothing Then
                     fstr.Close()
                 End If
             End Try
 
         Else
-            LanguageMessages.hideProgressBar(Me)
+            FrmMain.Instance.hideWaitCursor()
         End If
 
         'Ladenvorgang
