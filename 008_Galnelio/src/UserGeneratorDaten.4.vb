@@ -10,7 +10,7 @@ Partial Public Class UserGeneratorDaten
   Private Sub initStartPosZiegelraster()
     cbo_startposziegelraster.BeginUpdate()
 
-    For Each _StartPos As Galnelio.Dachzeichnung.Typ.StartPosition In Galnelio.Dachzeichnung.Typ.StartPosition.Values
+    For Each _StartPos As Galnelio.Dachzeichnung.Typ.StartPosition In CType(System.Enum.GetValues(GetType(Galnelio.Dachzeichnung.Typ.StartPosition)), Galnelio.Dachzeichnung.Typ.StartPosition())
       cbo_startposziegelraster.Items.Add(_StartPos)
     Next
 

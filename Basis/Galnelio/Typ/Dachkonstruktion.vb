@@ -37,6 +37,15 @@ Namespace Galnelio.Typ
             DACHKONSTRUKTION_MITTELQUERLATTUNG = New Dachkonstruktion("Dachkonstruktion_Dachkonstruktion_mittelquerlattung")
         End Sub
 
+        ''' <summary>Alle Dachkonstruktionen (die Shared-Werte dieser Klasse), wie Windlastzone.Values.</summary>
+        Public Shared ReadOnly Property Values As Dachkonstruktion()
+            Get
+                Return GetType(Dachkonstruktion).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static) _
+                    .Where(Function(f) f.FieldType Is GetType(Dachkonstruktion)) _
+                    .Select(Function(f) CType(f.GetValue(Nothing), Dachkonstruktion)).ToArray()
+            End Get
+        End Property
+
         Public Shared Operator =(ByVal p_objA As Dachkonstruktion, ByVal p_objB As Dachkonstruktion) As Boolean
             Return Base.Equals(p_objA, p_objB)
         End Operator
