@@ -188,6 +188,12 @@ Partial Public Class FrmPVSpeicher
         End If
     End Sub
 
+    ''' <summary>Bearbeiten und Löschen freigeben oder sperren.</summary>
+    Private Sub setzeBearbeitenAktiv(ByVal p_aktiv As Boolean)
+        buEdit.Enabled = p_aktiv
+        buDelete.Enabled = p_aktiv
+    End Sub
+
     ''' <summary>
     ''' Bearbeiten je nach Auswahl in der Übersichtsliste freigeben
     ''' </summary>
