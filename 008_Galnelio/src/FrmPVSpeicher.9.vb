@@ -11,7 +11,7 @@ Partial Public Class FrmPVSpeicher
     ''' <summary>
     ''' Rebuilds the compatibility list when it becomes visible, otherwise restores the storage data
     ''' groups. A unit counts as combinable when the inverter's KombinierbarePvSpeicher contains the
-    ''' edited unit's ID.
+    ''' edited unit's article number.
     ''' </summary>
     Private Sub lv_WRKompatiblitaet_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -27,8 +27,8 @@ Partial Public Class FrmPVSpeicher
             End If
         End If
 
-        ' Taken once; every Contains check below compares against this ID.
-        selectedSpeicherID = m_aktuelzuEditierendesPVSpeicher.ID
+        ' Taken once; every Contains check below compares against this article number.
+        selectedSpeicherID = m_aktuelzuEditierendesPVSpeicher.Artikelnummer
 
         ' Detached while rebuilding so that setting Checked on new items does not fire the check
         ' handler. It is reattached at the end in both branches.
