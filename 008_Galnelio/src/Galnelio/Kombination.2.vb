@@ -108,7 +108,7 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
             ' first occurrence.
             If Me.m_arrVerschaltungenWieOft(mindex_i) <> 0 Then
                 For mindex_j = mindex_i + 1 To Me.m_arrVerschaltungen.Count - 1
-                    If Me.m_arrVerschaltungen.Item(mindex_i) = Me.m_arrVerschaltungen.Item(mindex_j) Then
+                    If Verschaltung.Equals(Me.m_arrVerschaltungen.Item(mindex_i), Me.m_arrVerschaltungen.Item(mindex_j)) Then
                         Me.m_arrVerschaltungenWieOft(mindex_i) = Me.m_arrVerschaltungenWieOft(mindex_i) + Me.m_arrVerschaltungenWieOft(mindex_j)
                         Me.m_arrVerschaltungenWieOft(mindex_j) = 0
                         Me.m_arrVerschaltungenWelcheGruppe(mindex_j) = mindex_i
@@ -130,7 +130,7 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
                 ' Later entries are compared whatever their count, so this stays True after
                 ' gruppieren as long as equal entries remain in the list.
                 For mindex_j = mindex_i + 1 To Me.m_arrVerschaltungen.Count - 1
-                    If Me.m_arrVerschaltungen.Item(mindex_i) = Me.m_arrVerschaltungen.Item(mindex_j) Then
+                    If Verschaltung.Equals(Me.m_arrVerschaltungen.Item(mindex_i), Me.m_arrVerschaltungen.Item(mindex_j)) Then
                         Return True
                     End If
                 Next

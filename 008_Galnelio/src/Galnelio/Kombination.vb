@@ -197,7 +197,7 @@ Partial Public Class Kombination
                 'Wenn schon einmal übereinstimmend gefunden dann weiter
                 If verschaltungenBKopiert.IndexOf(j) <> -1 Then Continue For
 
-                If objA.m_arrVerschaltungen(i) = objB.m_arrVerschaltungen(j) Then
+                If Verschaltung.Equals(objA.m_arrVerschaltungen(i), objB.m_arrVerschaltungen(j)) Then
                     bAlleGleich = True
                     verschaltungenBKopiert.Add(j)
                     Exit For
