@@ -253,7 +253,7 @@ Partial Public Class FrmMain
         RaiseEvent RoofSelectedChanged(roofelemente)
 
         'wenn es kein Roofelement gibt
-        r_RoofModus = roofelemente.RoofModus
+        r_RoofModus = roofelemente.DachModus
 
         'Es gibt ein Roofelement
         If Not r_RoofModus = Dachzeichnung.enumDachModus.none Then
