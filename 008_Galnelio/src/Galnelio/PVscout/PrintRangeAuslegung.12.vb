@@ -80,15 +80,15 @@ Partial Public Class PrintRangeAuslegung
         If p_verschaltung.Modul.Bezeichnung.ToString().IndexOf("") = -1 Then
             ' Open-circuit voltage is highest at the lowest temperature. Multiplying by modules
             ' per string gives the string's peak voltage.
-            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), Einstellungen.MinimaleTemperatur), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.getLeerlaufspannung(Einstellungen.MinimaleTemperatur, 1000) * p_verschaltung.Strang.ModulAnzahl).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
+            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), g_projekt.TemperaturMin), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.getLeerlaufspannung(g_projekt.TemperaturMin, 1000) * p_verschaltung.Strang.ModulAnzahl).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
         Else
             ' This branch prints the module's stored value, with no temperature correction and no
             ' multiplication by module count.
             Dim l_leerlaufspannung As Decimal = p_verschaltung.Modul.Leerlaufspannung
-            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), Einstellungen.MinimaleTemperatur), l_leerlaufspannung.ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
+            p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), g_projekt.TemperaturMin), l_leerlaufspannung.ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
         End If
 
-        p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), Einstellungen.MaximaleTemperatur), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.getKurzschlussstrom(Einstellungen.MaximaleTemperatur, 1000)).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
+        p_printingArea = Me.doPrintKeyValueUnit(p_printingArea, String.Format(Me.PrintEngine.getText(""), g_projekt.TemperaturMax), Galnelio.Helper.Format.formatiere(l_interneVerschaltung.getKurzschlussstrom(g_projekt.TemperaturMax, 1000)).ToString() & "" & Me.PrintEngine.getText(""), l_halfWidth, "", 0)
 
         ' The inverter row is left out when there is no assignment or no inverter.
         If p_verschaltung.WechselrichterZuordnung IsNot Nothing Then
