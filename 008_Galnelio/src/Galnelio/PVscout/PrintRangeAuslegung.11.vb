@@ -276,7 +276,7 @@ Namespace Galnelio.PVscout
 
             ' Every step returns the remaining area below what it printed, so the order of the
             ' calls is the order of the rows.
-            p_printingArea = Me.reduzierePrintingArea(p_printingArea, 0.0!, headlineHeight)
+            p_printingArea = Me.PrintEngine.verkleinereBereich(p_printingArea, 0.0!, headlineHeight)
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.GetText(""), _
                                            CStr(p_pos), _
