@@ -47,11 +47,11 @@ Partial Public Class PrintRangeDachzeichnung
 
         f_hoeheBisher = 0
         f_pen = New Pen(Color.Black, 0.1F)
-        f_font = New Font(Galnelio.Druck.PrintEngine.Schriftart, 8.0F, FontStyle.Regular)
-        f_fontUeberschrift = New Font(Galnelio.Druck.PrintEngine.Schriftart, 13.0F, FontStyle.Bold)
+        f_font = New Font(Style.Font.Allgemein.getDefaultFontFamily, 8.0F, FontStyle.Regular)
+        f_fontUeberschrift = New Font(Style.Font.Allgemein.getDefaultFontFamily, 13.0F, FontStyle.Bold)
 
         'Überschrift eintragen
-        f_ueberschrift_text = String.Format(PrintEngine.getText("TITEL_STRANGVERSCHALTUNG"), PrintEngine.Projektname, Me.Titel)
+        f_ueberschrift_text = String.Format(PrintEngine.getText("TITEL_STRANGVERSCHALTUNG"), PrintEngine.ProjectPVscout.Projektdaten.Projektname, Me.Titel)
         f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top, p_printingArea.Width, PrintEngine.measureString(f_ueberschrift_text, f_fontUeberschrift).Height)
         PrintEngine.doPrintText(f_ueberschrift_text, f_fontUeberschrift, Brushes.Black, f_rechteck, Galnelio.Druck.PrintEngine.Alignment.LEFT)
         f_hoeheBisher += f_rechteck.Height
