@@ -89,7 +89,7 @@ Partial Public Class PrintRangeZusammenfassung
                 'Modultyp
                 p_printingArea = Me.doPrintKeyValueUnit(p_printingArea,
                                                     Me.PrintEngine.GetText("Modul") & ":",
-                                                    DachzeichnungsOverview.Hersteller & " - " & DachzeichnungsOverview.Bezeichnung,
+                                                    DachzeichnungsOverview.Hersteller & " - " & DachzeichnungsOverview.Bezeichnung.getArtikelText(),
                                                     column, "", 0.0F, False)
 
                 'Leistung in kWp
