@@ -33,10 +33,10 @@ Partial Public Class PrintRangeDachzeichnung
     Private Function getHauptueberschrift(ByVal p_Hauptueberschrift As String, ByVal p_DDZ As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_XtraShort As Boolean) As String
         Dim Bezeichnung As String
         ' When the project goes into the heading, p_DDZ must not be Nothing. p_XtraShort is passed
-        ' on to KuerzeText to choose how hard the name is shortened.
+        ' on to GetDachNameGekuerzt to choose how hard the name is shortened.
         If ProjektInUeberschrift() Then
             Bezeichnung = p_DDZ.Projektbezeichnung
-            Bezeichnung = KuerzeText(Bezeichnung, p_XtraShort)
+            Bezeichnung = GetDachNameGekuerzt(Bezeichnung, p_XtraShort)
             If ProjektInUeberschrift() Then
                 ' The empty string adds no separator. The shortened project name is placed
                 ' directly before the heading.
