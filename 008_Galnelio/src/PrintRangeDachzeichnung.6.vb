@@ -253,7 +253,7 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objGiebelgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -261,7 +261,7 @@ Partial Public Class PrintRangeDachzeichnung
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -273,15 +273,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objSchleppgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -293,15 +293,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminEckig IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -313,11 +313,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminRund IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Durchmesser), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -329,11 +329,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objDachfenster IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
