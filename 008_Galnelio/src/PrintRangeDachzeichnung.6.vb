@@ -162,19 +162,19 @@ Partial Public Class PrintRangeDachzeichnung
                 ' doPrintDreispaltig returns the label rectangle for the next row. The value and
                 ' unit rectangles must follow its Y. Otherwise every later value and unit would
                 ' print on the first row.
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionX), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionHorizontal_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionY), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionVertikal_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -182,15 +182,15 @@ Partial Public Class PrintRangeDachzeichnung
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleHorizontal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.PVModuleNebeneinander)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleVertikal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.PVModuleUebereinander)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModule)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.getAnzahlPVModuleGesamt())), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
