@@ -90,8 +90,8 @@ Partial Public Class PrintRangeDachzeichnung
         hoeheInfoblock = hoeheTitel + ObjektAbstand + anzahlZeilenInfoblock * zeilenHoehe + BlockAbstand
 
         i = 0
-        anzahlDachobjekte = p_DDZ.AnzahlDachobjekte
-        anzahlModulfelder = p_DDZ.AnzahlModulfelder
+        anzahlDachobjekte = p_DDZ.ListeDachobjekte.Count
+        anzahlModulfelder = p_DDZ.ListeModulfelder.Count
         anzahlBloecke = anzahlDachobjekte + anzahlModulfelder
 
         ' The loop resumes at the stored index. With no blocks, or with an index at or past the
@@ -243,7 +243,7 @@ Partial Public Class PrintRangeDachzeichnung
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), p_DDZ.ListeDachobjekte(i).Bezeichnung, PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), p_DDZ.ListeDachobjekte(i).Name, PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
