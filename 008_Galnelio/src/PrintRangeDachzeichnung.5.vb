@@ -83,7 +83,7 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' On a double-sided roof the roof azimuth is ignored and the module is turned by 180
         ' instead. The result is then normalised.
-        ausrichtung = pvm.Richtung + p_ddz.Azimut
+        ausrichtung = pvm.Richtung + p_ddz.Ausrichtung_grad
         If p_ddz.isDoppelseitig Then
             ausrichtung = pvm.Richtung + 180
         End If
@@ -107,7 +107,7 @@ Partial Public Class PrintRangeDachzeichnung
         ' in this box.
         legendeBox = New RectangleF(maßBox.Left, maßBox.Top, maßBox.Width, CSng(maßBox.Width * 0.6))
 
-        PrintEngine.DrawImage(zeichneHimmelsrichtung(p_DDZ.Azimut, My.Resources.Kompass), CSng(legendeBox.Left + legendeBox.Width * 0.2), legendeBox.Top, CSng(maßBox.Width * 0.6), CSng(maßBox.Width * 0.6))
+        PrintEngine.DrawImage(zeichneHimmelsrichtung(p_DDZ.Ausrichtung_grad, My.Resources.Kompass), CSng(legendeBox.Left + legendeBox.Width * 0.2), legendeBox.Top, CSng(maßBox.Width * 0.6), CSng(maßBox.Width * 0.6))
 
         himmelsrichtungsBox = New RectangleF(maßBox.Left, legendeBox.Bottom, maßBox.Width, CSng(maßBox.Width * 0.55))
         ' Later boxes start from the box returned here, so they follow whatever height the symbols
