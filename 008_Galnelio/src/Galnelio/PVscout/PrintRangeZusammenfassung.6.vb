@@ -113,7 +113,7 @@ Partial Public Class PrintRangeZusammenfassung
                     If This IsNot Nothing Then
                         lastAllgemein = New LastberechnungAllgemein(une, oStandort, This, True, False)
                         If lastAllgemein IsNot Nothing Then
-                            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(333) & "" & moDDZ.Bezeichnung & "", CStr(Math.Round(lastAllgemein.Gesamtlast_kN_m2, 2)) & "", x_pos_Right, "", 0.0F, False)
+                            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(333) & "" & moDDZ.Bezeichnung & "", CStr(Math.Round(lastAllgemein.Gesamtlast_kN_pro_m2, 2)) & "", x_pos_Right, "", 0.0F, False)
                         End If
                     End If
                 Next
