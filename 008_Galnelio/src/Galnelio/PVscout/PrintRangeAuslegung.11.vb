@@ -44,9 +44,9 @@ Namespace Galnelio.PVscout
 
                 With p_verschaltung
 
-                    If .Verkabelung IsNot Nothing AndAlso .Verkabelung.Strecken IsNot Nothing Then
+                    If .Verkabelung IsNot Nothing AndAlso .Verkabelung.KabelStreckeListeArr IsNot Nothing Then
 
-                        With CType(.Verkabelung.Strecken, Galnelio.Auslegung.Verkabelung.StreckeListeArray)
+                        With CType(.Verkabelung.KabelStreckeListeArr.KonvertiereZuSLA(), Galnelio.Auslegung.Verkabelung.StreckeListeArray)
 
                             If .getkabelstreckenlistenarr() IsNot Nothing Then
 
