@@ -90,8 +90,8 @@ Partial Public Class PrintRangeDachzeichnung
         hoeheInfoblock = hoeheTitel + ObjektAbstand + anzahlZeilenInfoblock * zeilenHoehe + BlockAbstand
 
         i = 0
-        anzahlDachobjekte = p_DDZ.AnzahlDachobjekte
-        anzahlModulfelder = p_DDZ.AnzahlModulfelder
+        anzahlDachobjekte = p_DDZ.ListeDachobjekte.Count
+        anzahlModulfelder = p_DDZ.ListeModulfelder.Count
         anzahlBloecke = anzahlDachobjekte + anzahlModulfelder
 
         ' The loop resumes at the stored index. With no blocks, or with an index at or past the
@@ -162,19 +162,19 @@ Partial Public Class PrintRangeDachzeichnung
                 ' doPrintDreispaltig returns the label rectangle for the next row. The value and
                 ' unit rectangles must follow its Y. Otherwise every later value and unit would
                 ' print on the first row.
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionX), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionHorizontal_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionY), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.PositionVertikal_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(modul.Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -182,15 +182,15 @@ Partial Public Class PrintRangeDachzeichnung
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleHorizontal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.PVModuleNebeneinander)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModuleVertikal)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.PVModuleUebereinander)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.AnzahlModule)), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(CDec(modul.getAnzahlPVModuleGesamt())), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -243,7 +243,7 @@ Partial Public Class PrintRangeDachzeichnung
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
-                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), p_DDZ.ListeDachobjekte(i).Bezeichnung, PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), p_DDZ.ListeDachobjekte(i).Name, PrintEngine.getText(""), rc, rcWert, rcEinheit)
                 rcWert.Y = rc.Y
                 rcEinheit.Y = rc.Y
 
@@ -253,7 +253,7 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objGiebelgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -261,7 +261,7 @@ Partial Public Class PrintRangeDachzeichnung
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -273,15 +273,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objSchleppgaube IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objSchleppgaube.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -293,15 +293,15 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminEckig IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminEckig.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -313,11 +313,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objKaminRund IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Durchmesser), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.Hoehe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objKaminRund.h_Hoehe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
@@ -329,11 +329,11 @@ Partial Public Class PrintRangeDachzeichnung
 
                     If objDachfenster IsNot Nothing Then
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Breite), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.a_Breite_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.Laenge), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objDachfenster.b_Tiefe_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 

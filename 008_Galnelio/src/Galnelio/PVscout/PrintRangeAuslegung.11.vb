@@ -44,9 +44,9 @@ Namespace Galnelio.PVscout
 
                 With p_verschaltung
 
-                    If .Verkabelung IsNot Nothing AndAlso .Verkabelung.Strecken IsNot Nothing Then
+                    If .Verkabelung IsNot Nothing AndAlso .Verkabelung.KabelStreckeListeArr IsNot Nothing Then
 
-                        With CType(.Verkabelung.Strecken, Galnelio.Auslegung.Verkabelung.StreckeListeArray)
+                        With CType(.Verkabelung.KabelStreckeListeArr.KonvertiereZuSLA(), Galnelio.Auslegung.Verkabelung.StreckeListeArray)
 
                             If .getkabelstreckenlistenarr() IsNot Nothing Then
 
@@ -276,7 +276,7 @@ Namespace Galnelio.PVscout
 
             ' Every step returns the remaining area below what it printed, so the order of the
             ' calls is the order of the rows.
-            p_printingArea = Me.reduzierePrintingArea(p_printingArea, 0.0!, headlineHeight)
+            p_printingArea = Me.PrintEngine.verkleinereBereich(p_printingArea, 0.0!, headlineHeight)
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.GetText(""), _
                                            CStr(p_pos), _
