@@ -61,7 +61,7 @@ Namespace Welvotia.Modulfeld
 
                 ' This is a square test, not a circle. Both axes must differ by less than 5, so a
                 ' clip exactly 5 away counts as distinct.
-                If Abs(buegel_getestet.X - p_Buegel.X) < 5 AndAlso Abs(buegel_getestet.Y - p_Buegel.Y) < 5 Then
+                If Abs(buegel_getestet.positionInCM.X - p_Buegel.positionInCM.X) < 5 AndAlso Abs(buegel_getestet.positionInCM.Y - p_Buegel.positionInCM.Y) < 5 Then
                     Return True
                 End If
 

@@ -49,14 +49,14 @@ Namespace Welvotia.Modulfeld
 			erzeugeQuerlattung()
 
 			' Upper brackets and all flashing sheets exist only in the flashing variant.
-			If Ausfuehrung.MitVerblechung Then
+			If Gestellsystem.Verblechung Then
 				erzeugeBuegelOben()
 				erzeugeFirstbleche()
 				erzeugeSeitenbleche()
 				erzeugeTraufschuerze()
 			End If
 
-			erzeugeBuegel()
+			setzeBuegel()
 
 		End Sub
 
@@ -121,7 +121,7 @@ Namespace Welvotia.Modulfeld
 			' The top edge moves up by exactly the height added, so the bottom edge stays where it
 			' was. With flashing the outline grows by 167 mm on each side. Without it, the left
 			' edge moves 44 mm and the right edge 43 mm.
-			If Ausfuehrung.MitVerblechung Then
+			If Gestellsystem.Verblechung Then
 				links_mm -= 167
 				oben_mm -= 283
 				breite_mm += 334
@@ -321,13 +321,13 @@ Namespace Welvotia.Modulfeld
 		''' </summary>
 		Private ReadOnly Property AbmessungFirstBlechLi_cm As SizeF
 			Get
-				Return New SizeF(Ausfuehrung.getAbmessungFirstBlechLinks_m(Modulausrichtung).Width * 100, Ausfuehrung.getAbmessungFirstBlechLinks_m(Modulausrichtung).Height * 100)
+				Return New SizeF(Gestellsystem.AbmessungFirstBlechLi_m(ModulausrichtungHochkant).Width * 100, Gestellsystem.AbmessungFirstBlechLi_m(ModulausrichtungHochkant).Height * 100)
 			End Get
 		End Property
 
 		Private ReadOnly Property AbmessungFirstBlechRe_cm As SizeF
 			Get
-				Return New SizeF(Ausfuehrung.getAbmessungFirstBlechRechts_m(Modulausrichtung).Width * 100, Ausfuehrung.getAbmessungFirstBlechRechts_m(Modulausrichtung).Height * 100)
+				Return New SizeF(Gestellsystem.AbmessungFirstBlechRe_m(ModulausrichtungHochkant).Width * 100, Gestellsystem.AbmessungFirstBlechRe_m(ModulausrichtungHochkant).Height * 100)
 			End Get
 		End Property
 
