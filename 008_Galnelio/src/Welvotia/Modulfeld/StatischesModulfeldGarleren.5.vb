@@ -191,7 +191,7 @@ Namespace Welvotia.Modulfeld
             End If
 
             ' Module Masse berücksichtigen
-            modul_SR = Garleren.getGarleRenModul(Me.Gestellsystem.Modul.Produkt)
+            modul_SR = ModDatenbankGarleRen.getGarleRenModul(Me.Gestellsystem.Modul.Artikelnummer)
 
             ModuleMasse = ModDatenbankGarleRen.berechneGarlerenModulmasse(Me.Gestellsystem.Modul)
             ' Only the first size in the list is used, and an empty list throws here. The sizes
@@ -206,7 +206,7 @@ Namespace Welvotia.Modulfeld
             If modul_SR IsNot Nothing Then
                 ' A module found in the GarleRen catalogue takes its catalogue weight plus a fixed
                 ' 3.5 instead of PVModul.Gewicht.
-                Modulgewicht_kg = modul_SR.Gewicht + 3.5
+                Modulgewicht_kg = modul_SR.Gewicht_kg + 3.5
             End If
 
             ' -------------------------- Windlasten -------------------------- 
