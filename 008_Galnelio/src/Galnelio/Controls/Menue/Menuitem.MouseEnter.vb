@@ -5,7 +5,7 @@ Namespace Galnelio.Controls.Menue
         ''' <summary>
         ''' Die Maus steht auf dem Eintrag (er wird hervorgehoben): ausgelöst mit Select.
         ''' </summary>
-        Public Event MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+        Public Event MouseEnter As System.EventHandler
 
         Protected Overrides Sub OnSelect(ByVal e As System.EventArgs)
             MyBase.OnSelect(e)
