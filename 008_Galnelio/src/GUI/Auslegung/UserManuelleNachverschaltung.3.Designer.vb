@@ -25,6 +25,9 @@ Partial Class UserManuelleNachverschaltung
     Private WithEvents lblGewaehlteVerschaltung As Galnelio.Controls.LabelLanguage
     Private WithEvents btnKlappProj As Galnelio.Controls.ButtonLanguage
     Private WithEvents btnKlappNV As Galnelio.Controls.ButtonLanguage
+    Private WithEvents pnlVerschaltung As System.Windows.Forms.Panel
+    Private WithEvents pnlHauptVerschaltung As System.Windows.Forms.Panel
+    Private WithEvents LabelDifferenzModultext2 As Galnelio.Controls.LabelLanguage
 #End Region
 
 End Class
