@@ -28,6 +28,10 @@ Namespace Galnelio.Artikel
                 DCAnschluss = p_Freischalter.DCAnschluss
                 maxEingangsquerschnitt_qmm = p_Freischalter.maxEingangsquerschnitt_qmm
                 maxAusgangsquerschnitt_qmm = p_Freischalter.maxAusgangsquerschnitt_qmm
+                UdcMax_V = p_Freischalter.UdcMax_V
+                ImaxProStrang_A = p_Freischalter.ImaxProStrang_A
+                ImaxGesamt_A = p_Freischalter.ImaxGesamt_A
+                AnzMPPTracker = p_Freischalter.AnzMPPTracker
             End If
         End Sub
 
@@ -68,6 +72,14 @@ Namespace Galnelio.Artikel
         Public Property maxEingangsquerschnitt_qmm As Double
         Public Property maxAusgangsquerschnitt_qmm As Double
 
+        ''' <summary>Größte DC-Eingangsspannung in V, größter Strom je Strang und gesamt in A (FrmDCFreischalterInfo).</summary>
+        Public Property UdcMax_V As Decimal
+        Public Property ImaxProStrang_A As Decimal
+        Public Property ImaxGesamt_A As Decimal
+
+        ''' <summary>Zahl der MPP-Tracker, auf die der Freischalter die Strings aufteilt (Verschaltung.8).</summary>
+        Public Property AnzMPPTracker As Integer
+
         Public Overrides Function Copy() As Object
             Return New Freischalter(Me)
         End Function
@@ -79,6 +91,10 @@ Namespace Galnelio.Artikel
                 Case "StranganzahlMax_Ausgang" : m_StranganzahlMax_Ausgang = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "maxEingangsquerschnitt_qmm" : maxEingangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Case "maxAusgangsquerschnitt_qmm" : maxAusgangsquerschnitt_qmm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
+                Case "UdcMax_V" : UdcMax_V = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "ImaxProStrang_A" : ImaxProStrang_A = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "ImaxGesamt_A" : ImaxGesamt_A = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadElementString(), 0)
+                Case "AnzMPPTracker" : AnzMPPTracker = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "DCAnschluss"
                     DCAnschluss = New Galnelio.Typ.Anschluss
                     DCAnschluss.ReadXml(p_reader)
@@ -95,6 +111,10 @@ Namespace Galnelio.Artikel
             p_writer.WriteElementString("StranganzahlMax_Ausgang", XmlConvert.ToString(m_StranganzahlMax_Ausgang))
             p_writer.WriteElementString("maxEingangsquerschnitt_qmm", XmlConvert.ToString(maxEingangsquerschnitt_qmm))
             p_writer.WriteElementString("maxAusgangsquerschnitt_qmm", XmlConvert.ToString(maxAusgangsquerschnitt_qmm))
+            p_writer.WriteElementString("UdcMax_V", XmlConvert.ToString(UdcMax_V))
+            p_writer.WriteElementString("ImaxProStrang_A", XmlConvert.ToString(ImaxProStrang_A))
+            p_writer.WriteElementString("ImaxGesamt_A", XmlConvert.ToString(ImaxGesamt_A))
+            p_writer.WriteElementString("AnzMPPTracker", XmlConvert.ToString(AnzMPPTracker))
             If DCAnschluss IsNot Nothing Then
                 p_writer.WriteStartElement("DCAnschluss")
                 DCAnschluss.WriteXml(p_writer)
