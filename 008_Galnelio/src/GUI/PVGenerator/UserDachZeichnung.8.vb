@@ -183,7 +183,7 @@ Partial Public Class UserDachZeichnung
             r_AbstandPVModuleHorizontal_mm = UserDachZeichnung.DatenDachzeichnungAbstandzwischenDenPVModulenBerechnen(CType(Roof1.DachDaten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
             ' The module is passed on only for BETONDACH roofs. Otherwise the vertical spacing is
             ' computed with Nothing as the module.
-            If Roof1.DachDaten.Dachkonstruktion.HasFlag(Galnelio.Typ.Dachkonstruktion.BETONDACH) Then
+            If Roof1.DachDaten.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
                 r_AbstandPVModuleVertikal_mm = UserDachZeichnung.DatenDachzeichnungAbstandzwischenDenPVModulenBerechnenIn_Sparrenrichtung(CType(Roof1.DachDaten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
             Else
                 r_AbstandPVModuleVertikal_mm = UserDachZeichnung.DatenDachzeichnungAbstandzwischenDenPVModulenBerechnenIn_Sparrenrichtung(CType(Roof1.DachDaten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, p_IstHochkant, Nothing)
@@ -203,7 +203,7 @@ Partial Public Class UserDachZeichnung
                 r_PVModulLaenge_mm = PVModulLaengeOriginal_mm
             End If
 
-            If Roof1.DachDaten.Dachkonstruktion.HasFlag(Galnelio.Typ.Dachkonstruktion.BETONDACH) Then
+            If Roof1.DachDaten.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
                 ' The length is scaled by cos(25°). For example, 1700 mm becomes about 1540.7 mm.
                 ' This happens after the swap, so it applies to whichever side ended up as the
                 ' length.
