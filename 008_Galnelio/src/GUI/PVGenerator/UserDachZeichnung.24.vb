@@ -36,7 +36,7 @@ Partial Public Class UserDachZeichnung
         Dim hakenProQm As Double = anzahlHaken / modulflaecheQm
 
         ' Throws InvalidCastException unless the mounting system is a BasisGestellZenlalio.
-        gui_bis = CDbl(DirectCast(DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).HakenProQm(daten.Dachkonstruktion))
+        gui_bis = CDbl(DirectCast(DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).getHakenProQm(daten.Materialart))
 
         ' Warns when the required hooks per m² exceed the actual value, which is shown rounded to
         ' 2 decimals. ret is only ever set to False, so an earlier False from the caller is kept.
