@@ -72,7 +72,7 @@ Partial Public Class UserPVSpeicherAlternativen
         ' With zero or one combination, m_index keeps its previous value.
         If Me.m_KombinationMitAkkuList.getKombinationen.Count > 1 Then
 
-            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Me.m_KombinationMitAkkuList = p_kombinationListe Then
+            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Me.m_KombinationMitAkkuList Is p_kombinationListe Then
 
                 m_index = 0
 
@@ -87,7 +87,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 ' both unchanged; current not found ends with m_index equal to the count.
                 For Each kombi As Galnelio.Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
 
-                    If kombi <> p_aktuelleKombination Then
+                    If kombi IsNot p_aktuelleKombination Then
 
                         Me.m_index = i + 1
                         Me.m_indexStart = i
@@ -118,7 +118,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 Me.m_maxIndex = Me.m_KombinationMitAkkuList.getKombinationen.Count
 
                 Me.labPR.GroupingActive = True
-                Me.labPR.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
+                Me.labPR.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, ModPVscout.getAbriegelungsfaktor()))
 
                 Me.labGesamtLeistung.GroupingActive = True
                 ' The yield is divided by 1000 before display, e.g. 12500 shows as 12.5.
@@ -132,7 +132,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 Me.labLeistungsverhaeltnis.Value = CStr(Galnelio.Auslegung.Kombination.getLeistungsverhaeltnis(Me.m_KombinationMitAkkuList.Item(Me.m_index), True, True, CDbl(versorgungsgrad)))
 
                 Me.labSpezErtrag.GroupingActive = True
-                Me.labSpezErtrag.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, g_VersionKalkulationsgrundlage))
+                Me.labSpezErtrag.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, ModPVscout.getAbriegelungsfaktor()))
 
                 Me.labAnzahlWR.GroupingActive = True
                 Me.labAnzahlWR.Value = CStr(Galnelio.Auslegung.Kombination.getAnzahlWechselrichter(Me.m_KombinationMitAkkuList.Item(Me.m_index)))

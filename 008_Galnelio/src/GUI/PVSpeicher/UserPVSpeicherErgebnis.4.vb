@@ -120,7 +120,7 @@ Partial Public Class UserPVSpeicherErgebnis
             If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Not Me.m_KombinationMitAkkuList.Item(m_index) Is Nothing Then
 
                 Me.pgrAnlageErtrag.Visible = True
-                Me.pgrAnlageErtrag.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray()))
+                Me.pgrAnlageErtrag.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
 
                 Me.txtAnlageErtrag.Visible = True
                 ' Dividing by 1000 shows the kWh total in thousands, e.g. 5400 kWh becomes 5.4.
@@ -137,7 +137,7 @@ Partial Public Class UserPVSpeicherErgebnis
                 Me.labEigenverbrauch.Text = CStr(Galnelio.Auslegung.Kombination.Data.getAnteilEinspeisungUndEigenverbrauch(Me.m_KombinationMitAkkuList.Item(m_index), True, True, waehrung_faktor))
 
                 Me.txtAnlageSpezErtragMitAkku.Visible = True
-                Me.txtAnlageSpezErtragMitAkku.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray))
+                Me.txtAnlageSpezErtragMitAkku.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray, ModPVscout.getAbriegelungsfaktor()))
 
                 Me.txtSelbstverbrauchEigenverbrauch.TabIndex = 70
                 Me.txtSelbstverbrauchEigenverbrauch.Width = 165
@@ -151,7 +151,7 @@ Partial Public Class UserPVSpeicherErgebnis
 
                 Me.txtAnlageErtragOhneAkku.Visible = True
                 ' CInt rounds half to even, so 5400.5 kWh shows as 5400.
-                Me.txtAnlageErtragOhneAkku.Text = CStr(CInt(Galnelio.Auslegung.Kombination.Data.getGesamtertrag_kWh(Me.m_KombinationMitAkkuList.Item(m_index))))
+                Me.txtAnlageErtragOhneAkku.Text = CStr(CInt(Me.m_KombinationMitAkkuList.Item(m_index).getGesamtErtrag_kWh(False)))
 
                 ' The specific yield without storage is shown only under the 70 % or 60 % feed-in
                 ' rule.
