@@ -122,23 +122,23 @@ Partial Public Class UserPVSpeicherAlternativen
 
                 Me.labGesamtLeistung.GroupingActive = True
                 ' The yield is divided by 1000 before display, e.g. 12500 shows as 12.5.
-                Me.labGesamtLeistung.Value = CStr(Galnelio.Auslegung.Kombination.getErtraege(Me.m_KombinationMitAkkuList.Item(Me.m_index), False) / 1000)
+                Me.labGesamtLeistung.Value = CStr(Me.m_KombinationMitAkkuList.Item(Me.m_index).getGesamtErtrag_kWh(False) / 1000)
 
                 Me.labLeistungsverhaeltnis.GroupingActive = True
 
                 Dim versorgungsgrad As Decimal
                 versorgungsgrad = ModPVscout.g_projekt.Versorgungsgrad
 
-                Me.labLeistungsverhaeltnis.Value = CStr(Galnelio.Auslegung.Kombination.getLeistungsverhaeltnis(Me.m_KombinationMitAkkuList.Item(Me.m_index), True, True, CDbl(versorgungsgrad)))
+                Me.labLeistungsverhaeltnis.Value = CStr(Me.m_KombinationMitAkkuList.Item(Me.m_index).getLeistungsverhaeltnis(True, True, CDbl(versorgungsgrad)))
 
                 Me.labSpezErtrag.GroupingActive = True
                 Me.labSpezErtrag.Value = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.Item(Me.m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray, ModPVscout.getAbriegelungsfaktor()))
 
                 Me.labAnzahlWR.GroupingActive = True
-                Me.labAnzahlWR.Value = CStr(Galnelio.Auslegung.Kombination.getAnzahlWechselrichter(Me.m_KombinationMitAkkuList.Item(Me.m_index)))
+                Me.labAnzahlWR.Value = CStr(Me.m_KombinationMitAkkuList.Item(Me.m_index).getAnzahlWechselrichter())
 
                 Me.labAnzahlModule.GroupingActive = True
-                Me.labAnzahlModule.Value = CStr(Galnelio.Auslegung.Kombination.getAnzahlModule(Me.m_KombinationMitAkkuList.Item(Me.m_index), False))
+                Me.labAnzahlModule.Value = CStr(Me.m_KombinationMitAkkuList.Item(Me.m_index).getAnzahlModule(False))
 
                 ' The diagram button is only shown here, never hidden; only the reset branch hides
                 ' it.
@@ -147,7 +147,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 End If
 
                 Me.labPhasenschieflast.GroupingActive = True
-                Me.labPhasenschieflast.Value = CStr(Galnelio.Auslegung.Kombination.getPhasenschieflast_kVA(Me.m_KombinationMitAkkuList.Item(Me.m_index), True) / 1000)
+                Me.labPhasenschieflast.Value = CStr(Me.m_KombinationMitAkkuList.Item(Me.m_index).getPhasenschieflast(True) / 1000)
 
                 Me.btnAkkuPie.Refresh()
 
