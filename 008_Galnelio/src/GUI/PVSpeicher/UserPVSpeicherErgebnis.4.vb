@@ -127,7 +127,7 @@ Partial Public Class UserPVSpeicherErgebnis
                 Me.txtAnlageErtrag.Text = CStr(Me.m_KombinationMitAkkuList.Item(m_index).getGesamtErtrag_kWh(False) / 1000)
 
                 Me.txtAnlageErtragMitAkku.Visible = True
-                Me.txtAnlageErtragMitAkku.Text = CStr(Galnelio.Auslegung.Kombination.Data.getGesamtErtrag_PVStrom_kWh(Me.m_KombinationMitAkkuList.Item(m_index), True) / 1000)
+                Me.txtAnlageErtragMitAkku.Text = CStr(Me.m_KombinationMitAkkuList.Item(m_index).getGesamtErtrag_kWh(True) / 1000)
 
                 Me.labEigenverbrauch.Visible = True
                 Me.grpEigenverbrach.Visible = True
