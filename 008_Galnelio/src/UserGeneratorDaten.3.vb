@@ -34,7 +34,7 @@ Partial Public Class UserGeneratorDaten
         index = ComboDachkonstruktion.SelectedIndex
         ComboDachkonstruktion.Items.Clear()
 
-        For Each lAkt_index In getAlleDachkonstruktionen()
+        For Each lAkt_index In Galnelio.Typ.Dachkonstruktion.Values
             akt_index = lAkt_index
             ' BETONDACH is never offered in this list.
             If akt_index <> Dachkonstruktion.BETONDACH Then
