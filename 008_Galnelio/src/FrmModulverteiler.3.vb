@@ -56,7 +56,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
 					.Add(modulverteiler.ID.ToString())
-					.Add(modulverteiler.Anzahl.ToString("G"))
+					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With
 
 				intCounter += 1
@@ -81,7 +81,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
 					.Add(modulverteiler.ID.ToString())
-					.Add(modulverteiler.Anzahl.ToString("G"))
+					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With
 
 				intCounter += 1
@@ -106,7 +106,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 					.Add(modulverteiler.Anschluss.ToString())
 					.Add(modulverteiler.getAnschlussType.ToString())
 					.Add(modulverteiler.ID.ToString())
-					.Add(modulverteiler.Anzahl.ToString("G"))
+					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With
 
 				intCounter += 1
