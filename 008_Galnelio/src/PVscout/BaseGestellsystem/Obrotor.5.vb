@@ -69,7 +69,7 @@ Namespace PVscout.BaseGestellsystem
 
                 ' Capacity comes in newtons and is divided by 1000 to match the kN loads, e.g.
                 ' 1500 N gives 1.5 kN.
-                iAnzNP = AnzahlNiederhaltendePunkte(fAbhebung_kN, blech.Tragfaehigkeit_N(g.Befestigungsmittel) / 1000)
+                iAnzNP = AnzahlNiederhaltendePunkte(fAbhebung_kN, blech.getZulaessigeAnkerbelastung_N(g.Befestiger) / 1000)
 
                 ' A count of -1 is treated as failure for the whole check.
                 If iAnzNP = -1 Then
@@ -81,7 +81,7 @@ Namespace PVscout.BaseGestellsystem
                 ' gives 1.5 kN each.
                 fAbhebungProJ_kN = fAbhebung_kN / iAnzNP
 
-                fBefest_kN = blech.Tragfaehigkeit_N(g.Befestigungsmittel) / 1000
+                fBefest_kN = blech.getZulaessigeAnkerbelastung_N(g.Befestiger) / 1000
 
                 ' A non-negative load per point passes without the ratio test. Ratios from 1 to 5
                 ' set no failure either; only a ratio below 1 fails.
@@ -189,7 +189,7 @@ Namespace PVscout.BaseGestellsystem
 
                 ' The point count comes from the uplift, as in the fastener check, even though
                 ' snow and wind load the rail.
-                iAnzNP = AnzahlNiederhaltendePunkte(fAbhebung_kN, blech.Tragfaehigkeit_N(g.Befestigungsmittel) / 1000)
+                iAnzNP = AnzahlNiederhaltendePunkte(fAbhebung_kN, blech.getZulaessigeAnkerbelastung_N(g.Befestiger) / 1000)
 
                 If iAnzNP = -1 Then
                     bIsOK = False
