@@ -22,13 +22,13 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' Items(0) of lvHaken must exist and carry a Haken tag, or this throws. The unit
             ' depends on whether that first entry counts as a hook and on which of the two rail
             ' lists is built.
-            If Me.istHaken(CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken)) AndAlso p_lv.Name = lvAuslastungSchiene.Name Then
+            If CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken).istHaken() AndAlso p_lv.Name = lvAuslastungSchiene.Name Then
                 l_einheit = Uebersetzung.GetText("")
-            ElseIf Me.istHaken(CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken)) AndAlso p_lv.Name = lvAuslastungSchieneMt.Name Then
+            ElseIf CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken).istHaken() AndAlso p_lv.Name = lvAuslastungSchieneMt.Name Then
                 l_einheit = Uebersetzung.GetText("")
-            ElseIf Not Me.istHaken(CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken)) AndAlso p_lv.Name = lvAuslastungSchiene.Name Then
+            ElseIf Not CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken).istHaken() AndAlso p_lv.Name = lvAuslastungSchiene.Name Then
                 l_einheit = Uebersetzung.GetText("")
-            ElseIf Not Me.istHaken(CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken)) AndAlso p_lv.Name = lvAuslastungSchieneMt.Name Then
+            ElseIf Not CType(Me.lvHaken.Items(0).Tag, Calnovia.Artikel.Haken).istHaken() AndAlso p_lv.Name = lvAuslastungSchieneMt.Name Then
                 l_einheit = Uebersetzung.GetText("")
             End If
         End If
