@@ -133,18 +133,18 @@ Partial Public Class UserGestellsystemObrotor
             Registerkarten.AddUeberschrift(Uebersetzung.getText(241, 242, 236))
         End If
 
-        Registerkarten.AddRegisterkarte("", "")
-        Registerkarten.AddRegisterkarte("", "")
-        Registerkarten.AddRegisterkarte("", "")
+        Me.rkRegisterkarten.AddRegisterkarte("", "")
+        Me.rkRegisterkarten.AddRegisterkarte("", "")
+        Me.rkRegisterkarten.AddRegisterkarte("", "")
 
         If LizenzManager.ErweiterungFreigeschaltet() Then
-            Registerkarten.AddRegisterkarte("", "")
+            Me.rkRegisterkarten.AddRegisterkarte("", "")
         End If
 
         ' Runs after every tab has been added, so the stored key can match a licence-dependent
         ' tab.
-        Registerkarten.ShowRegisterkarte(pRegisterkarte.Schluessel)
-        Registerkarten.SelectRegisterkarte(pRegisterkarte.Schluessel)
+        Me.rkRegisterkarten.ShowRegisterkarte(pRegisterkarte.Schluessel)
+        Me.rkRegisterkarten.SelectRegisterkarte(pRegisterkarte.Schluessel)
     End Sub
 
     ''' <summary>
