@@ -64,7 +64,7 @@ Partial Public Class Calnovia
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function getAusdruckSchemabildAutokalkulator() As Galnelio.Artikel.Artikel
-        Return Artikeldatenbank.getArtikel(399264, PublicArticleScopes.ItemsOnly)
+        Return ModPVscout.getArtikelAusDB(399264)
     End Function
 
     ''' <summary>
@@ -73,7 +73,7 @@ Partial Public Class Calnovia
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function getMontageanleitungStandardSchraegdachFlachdach() As Galnelio.Artikel.Artikel
-        Return Artikeldatenbank.getArtikel(399284, PublicArticleScopes.ItemsOnly)
+        Return ModPVscout.getArtikelAusDB(399284)
     End Function
 
     ''' <summary>
@@ -82,7 +82,7 @@ Partial Public Class Calnovia
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function getProfilverbinderProduktblattAnwendungshinweise() As Galnelio.Artikel.Artikel
-        Return Artikeldatenbank.getArtikel(399304, PublicArticleScopes.ItemsOnly)
+        Return ModPVscout.getArtikelAusDB(399304)
     End Function
 
     ''' <summary>
@@ -91,7 +91,7 @@ Partial Public Class Calnovia
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function getSystemstatikGrundausfuehrungSchraegdach() As Galnelio.Artikel.Artikel
-        Return Artikeldatenbank.getArtikel(399324, PublicArticleScopes.ItemsOnly)
+        Return ModPVscout.getArtikelAusDB(399324)
     End Function
 
     ''' <summary>
@@ -100,7 +100,7 @@ Partial Public Class Calnovia
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function getSystemstatikGrundausfuehrungFlachdach() As Galnelio.Artikel.Artikel
-        Return Artikeldatenbank.getArtikel(399340, PublicArticleScopes.ItemsOnly)
+        Return ModPVscout.getArtikelAusDB(399340)
     End Function
 
     ''' <summary>
@@ -110,7 +110,7 @@ Partial Public Class Calnovia
     ''' <remarks></remarks>
     Private Function getEndkappenFuerSoloProfiPlus() As Galnelio.Artikel.Artikel
 
-        Return Artikeldatenbank.getArtikel(399360, PublicArticleScopes.ItemPropertiesOnly)
+        Return ModPVscout.getArtikelAusDB(399360)
     End Function
     ''' <summary>
     ''' liefert das Grundprofil
