@@ -206,7 +206,7 @@ Public Class UserKundendaten
         Me.labKundenNr.Text = obj.Kundennummer
     End Sub
 
-    Public Sub SaveMe()
+    Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe
         RaiseEvent KundenDatenSchreiben(Me, Me.getKundendaten)
     End Sub
 
