@@ -240,7 +240,7 @@ Partial Module ModPVscout
             End If
 
             ' Each missing project file discards the loaded project and cancels the opening.
-            If g_projekt.hatDaecherliste_ProjektInfos() AndAlso (Not IO.File.Exists(getPfadProjektdateien())) Then
+            If g_projekt.hatDaecherliste_ProjektInfos() AndAlso (Not IO.File.Exists(getPfadProjekte())) Then
                 g_projekt = New Projekt
                 MessageBox.Show(PVscout.Sprache.Sprache.getText("Die Projektdatei '|' wurde im PVScout nicht gefunden."))
                 Return False

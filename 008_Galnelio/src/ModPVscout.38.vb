@@ -137,7 +137,7 @@ Partial Public Module ModPVscout
         If g_projekt.FilterWechselrichter Is Nothing Then
             Exit Sub
         End If
-        g_projekt.FilterWechselrichter.LeistungsfaktorCosPhi = Decimal.Zero
+        g_projekt.FilterWechselrichter.Leistungsfaktor_CosPhi = Decimal.Zero
     End Sub
 
     Public ReadOnly Property LeistungsfaktorCosPhi() As Decimal
