@@ -12,14 +12,14 @@ Partial Public Class FrmKundendaten
         ' A Nothing record clears every field, which leaves the form empty for a new entry.
         If Not p_Kontakt Is Nothing Then
             With p_Kontakt
-                Me.tbFirma.Text = p_Kontakt.m_Firma
-                Me.tbNamePerson.Text = p_Kontakt.m_Name
+                Me.tbFirma.Text = p_Kontakt.Firma
+                Me.tbNamePerson.Text = p_Kontakt.Name
                 Me.tbNachname.Text = .Name
                 Me.tbVorname.Text = .VorName
-                Me.TextBoxStrasseHausnummer.Text = .m_Strasse
+                Me.TextBoxStrasseHausnummer.Text = .Strasse
                 Me.mbIban.Text = .m_Iban
-                Me.tbOrtFirma.Text = .m_Ort
-                Me.tbEmail.Text = .m_Email
+                Me.tbOrtFirma.Text = .Ort
+                Me.tbEmail.Text = .Email
                 Me.mbTelefon1.Text = .m_Telefon1
                 Me.mbTelefon2.Text = .m_Telefon2
                 Me.TextBoxLaenderKurzel.Text = .m_LaenderKurzel
