@@ -90,7 +90,7 @@ Partial Public Module ModPVscout
 
     End Sub
 
-    Private Sub g_dlgMain_eventUserFilterWechselrichterWerteSpeicheren(ByVal p_sender As Object, ByVal p_lstFiler As Object, ByVal p_filter As Object, ByVal p_lstArtikelnummern As System.Collections.Generic.List(Of String), ByVal p_WRSicherungZeichnen As Boolean) Handles g_dlgMain.eventUserFilterWechselrichterWerteSpeicheren
+    Private Sub g_dlgMain_eventUserFilterWechselrichterWerteSpeicheren(ByVal p_sender As Object, ByVal p_lstFiler As Object, ByVal p_filter As Object, ByVal p_lstArtikelnummern As System.Collections.Generic.List(Of String), ByVal p_WRSicherungZeichnen As Boolean) Handles g_dlgMain.eventUserFilterWechselrichterWerteSpeichern
         ' Filterliste
         writeListeFilterWechselrichter(p_lstFiler)    'Formaldaten speichern..!!
 
@@ -168,7 +168,7 @@ Partial Public Module ModPVscout
 
     End Sub
 
-    Private Sub g_dlgMain_eventUserFilterWechselrichterAuslegungMoeglich(ByVal p_sender As Object, ByRef r_auslegungMoeglich As Boolean) Handles g_dlgMain.eventUserFilterWechselrichterAuslegungMoeglich
+    Private Sub g_dlgMain_eventUserFilterWechselrichterAuslegungMoeglich(ByVal p_sender As Object, ByRef r_auslegungMoeglich As Boolean) Handles g_dlgMain.eventUserFilterWechselrichterTesterAuslegungMoeglich
 
         'Ist Auslegung noch möglich? Prüfung
         Dim gesamtModulAnzahl As Integer = 0
