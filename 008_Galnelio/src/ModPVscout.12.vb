@@ -133,7 +133,7 @@ Partial Public Module ModPVscout
         Dim tmp_OrderData As Galnelio.ERP.OrderData
 
         ' An empty or missing name returns Nothing and nothing is read.
-        If isNullOrEmpty(p_filenameWithoutExtension) Then Return Nothing
+        If String.IsNullOrEmpty(p_filenameWithoutExtension) Then Return Nothing
 
         ' The extension is removed here because the deserializer adds it again. Replace removes
         ' every occurrence in the name, not only a trailing one.
