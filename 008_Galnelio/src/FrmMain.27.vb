@@ -52,7 +52,7 @@ Partial Public Class FrmMain
                         ' ID equals p_DachIDZuModulanzahl.
                         If TypeOf SplitContainerArbeitsbereich.ActiveControl Is GUI.PVGenerator.UserDachZeichnung Then
                             If dz.ID = getAktuellesDach().ID Then
-                                p_modulanzahl = DirectCast(getMainForm().SplitContainerArbeitsbereich.ActiveControl, GUI.PVGenerator.UserDachZeichnung).AnzahlModule
+                                p_modulanzahl = DirectCast(getMainForm().SplitContainerArbeitsbereich.ActiveControl, GUI.PVGenerator.UserDachZeichnung).AktuelleAnzahlModule
                             End If
                         End If
 

@@ -82,7 +82,7 @@ Partial Public Class FrmMain
             ' The TypeOf check above ensures TryCast returns a roof drawing here, never Nothing,
             ' so no null check is needed before the call.
             Dim Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
-            Dach.ModulSelect()
+            Dach.selectiereOderDeselektierAlleModule()
         End If
 
     End Sub
@@ -111,7 +111,7 @@ Partial Public Class FrmMain
 
             Dim Dach As UserDachZeichnung
             Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
-            Dach.Properties()
+            Dach.zeigeEigenschaftenAn()
         End If
     End Sub
 
@@ -124,7 +124,7 @@ Partial Public Class FrmMain
         If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserDachZeichnung Then
             Dim Dach As UserDachZeichnung
             Dach = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserDachZeichnung)
-            Dach.Statik()
+            Dach.StatikAnpassen()
         End If
     End Sub
     ''' <summary>
