@@ -56,4 +56,15 @@ Partial Public Class UserStoerobjekt
     Private m_HauptdachTiefe_m As Decimal
     Private m_HauptdachNeigung_grad As Decimal
 
+    ''' <summary>
+    ''' The obstruction panel of p_parent for the main roof whose values ModPVscout.FrmStoerobjekt_HauptdachWerteHolen gives.
+    ''' </summary>
+    Public Sub New(ByVal p_parent As System.Windows.Forms.Form, ByVal p_HauptdachFirsthoehe_m As Decimal, ByVal p_HauptdachBreite_m As Decimal, ByVal p_HauptdachTiefe_m As Decimal, ByVal p_HauptdachNeigung_grad As Decimal)
+        m_parentForm = p_parent
+        m_HauptdachFirsthoehe_m = p_HauptdachFirsthoehe_m
+        m_HauptdachBreite_m = p_HauptdachBreite_m
+        m_HauptdachTiefe_m = p_HauptdachTiefe_m
+        m_HauptdachNeigung_grad = p_HauptdachNeigung_grad
+    End Sub
+
 End Class

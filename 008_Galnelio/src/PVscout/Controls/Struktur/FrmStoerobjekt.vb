@@ -18,6 +18,19 @@ Partial Public Class FrmStoerobjekt
 #Region "Methods"
 
     ''' <summary>
+    ''' The obstruction dialog of p_parent for the main roof whose values ModPVscout.FrmStoerobjekt_HauptdachWerteHolen gives.
+    ''' </summary>
+    Public Sub New(ByVal p_parent As System.Windows.Forms.Form, ByVal p_HauptdachFirsthoehe_m As Decimal, ByVal p_HauptdachBreite_m As Decimal, ByVal p_HauptdachTiefe_m As Decimal, ByVal p_HauptdachNeigung_grad As Decimal)
+        MyBase.New()
+        InitializeComponent()
+        Me.Owner = p_parent
+        m_HauptdachFirsthoehe_m = p_HauptdachFirsthoehe_m
+        m_HauptdachBreite_m = p_HauptdachBreite_m
+        m_HauptdachTiefe_m = p_HauptdachTiefe_m
+        m_HauptdachNeigung_grad = p_HauptdachNeigung_grad
+    End Sub
+
+    ''' <summary>
     ''' Reloads the stored obstruction into the editor whenever the dialog is activated.
     ''' </summary>
     Public Sub setAktiv()
