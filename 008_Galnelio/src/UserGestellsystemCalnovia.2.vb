@@ -47,7 +47,7 @@ Partial Public Class UserGestellsystemCalnovia
 
         'Datensatz aus Datenblatt
         Dim l_Dachdatensatz As PVscout.Dachzeichnung.DatenDachzeichnung  'WICHTIG: Die Variablen müssen aus der Datensatzklass auch den gleichen Namen haben, wie die Control-Namen der Textboxen.
-        l_Dachdatensatz = getDatensatz()
+        l_Dachdatensatz = getAktuellesDach()
 
         '***************************************
         ' Gestell erzeugen
