@@ -238,8 +238,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             Try
                 ' A tilt outside 1 to 90 counts as unset. The project's tilt is used only if it is
                 ' above 1, so a tilt of exactly 1 falls back to the preset.
-                If AktuellesProjekt IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem.Neigungswinkel > 1 Then
-                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(AktuellesProjekt.Gestellsystem.Neigungswinkel)
+                If AktuellesProjekt IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem IsNot Nothing AndAlso AktuellesProjekt.Gestellsystem.NeigungWinkel_Grad > 1 Then
+                    DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(AktuellesProjekt.Gestellsystem.NeigungWinkel_Grad)
                 Else
                     DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
