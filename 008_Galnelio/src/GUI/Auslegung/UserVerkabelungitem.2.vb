@@ -47,8 +47,8 @@ Namespace GUI.Auslegung
                 AddHandler .labPVModuleInfo.MouseEnter, New System.EventHandler(AddressOf Me.openVerkabelungDCTrennschalterbisPV_MouseEnter)
                 AddHandler .labPVModuleInfo.MouseLeave, New System.EventHandler(AddressOf Me.openVerkabelungDCTrennschalterbisPV_MouseLeave)
                 ' Both sections get the same colour, m_Color, after all handlers are attached.
-                .setzeFarbeWRbisDCTrennschalter(m_Color)
-                .setzeFarbeDCTrennschalterbisPV(m_Color)
+                .zeichneWRtoDCKabel(m_Color)
+                .zeichneDCtoPVKabel(m_Color)
             End With
         End Sub
 
@@ -99,9 +99,9 @@ Namespace GUI.Auslegung
                 AddHandler .labPVModuleInfo.MouseLeave, New System.EventHandler(AddressOf Me.openVerkabelungYSteckerbisPV_MouseLeave)
                 ' All three sections are coloured with m_Color, in the same order as the cable
                 ' run.
-                .setzeFarbeWRbisDCTrennschalter(m_Color)
-                .setzeFarbeDCTrennschalterbisYStecker(m_Color)
-                .setzeFarbeYSteckerbisPV(m_Color)
+                .zeichneWRtoDCKabel(m_Color)
+                .zeichneDCtoYSteckerKabel(m_Color)
+                .zeichneYSteckerPVKabel(m_Color)
             End With
         End Sub
 
@@ -150,8 +150,8 @@ Namespace GUI.Auslegung
                 AddHandler .labPVModuleInfo.MouseEnter, New EventHandler(AddressOf Me.openVerkabelungMV1bisPV_MouseEnter)
                 AddHandler .labPVModuleInfo.MouseLeave, New EventHandler(AddressOf Me.openVerkabelungMV1bisPV_MouseLeave)
                 ' Both sections get m_Color once their handlers are in place.
-                .setzeFarbeWRbisMV1(m_Color)
-                .setzeFarbeMV1bisPV(m_Color)
+                .zeichneWRtoMV1Kabel(m_Color)
+                .zeichneMV1toPVKabel(m_Color)
             End With
         End Sub
 

@@ -56,9 +56,9 @@ Namespace GUI.Auslegung
 
                 ' Each run is coloured by its own setter, all with the same m_Color, matching the
                 ' three runs wired above.
-                .setzeFarbeWRbisMV1(m_Color)
-                .setzeFarbeMV1bisYStecker(m_Color)
-                .setzeFarbeYSteckerbisPV(m_Color)
+                .zeichneWRtoMV1Kabel(m_Color)
+                .zeichneMV1toYSteckerKabel(m_Color)
+                .zeichneYSteckerPVKabel(m_Color)
             End With
         End Sub
 
@@ -102,9 +102,9 @@ Namespace GUI.Auslegung
                 AddHandler .kabelLinie7.MouseEnter, AddressOf openVerkabelungMV2bisPV_MouseEnter
                 AddHandler .kabelLinie7.MouseLeave, AddressOf openVerkabelungMV2bisPV_MouseLeave
 
-                .setzeFarbeWRbisMV1(m_Color)
-                .setzeFarbeMV1bisMV2(m_Color)
-                .setzeFarbeMV2bisPV(m_Color)
+                .zeichneWRtoMV1Kabel(m_Color)
+                .zeichneMV1toMV2Kabel(m_Color)
+                .zeichneMV2toPVKabel(m_Color)
             End With
         End Sub
 
@@ -155,10 +155,10 @@ Namespace GUI.Auslegung
 
                 ' There are four colour calls, one per run, in the same order as the four menu
                 ' entries.
-                .setzeFarbeWRbisMV1(m_Color)
-                .setzeFarbeMV1bisMV2(m_Color)
-                .setzeFarbeMV2bisYStecker(m_Color)
-                .setzeFarbeYSteckerbisPV(m_Color)
+                .zeichneWRtoMV1Kabel(m_Color)
+                .zeichneMV1toMV2Kabel(m_Color)
+                .zeichneMV2toYSteckerKabel(m_Color)
+                .zeichneYSteckerPVKabel(m_Color)
             End With
         End Sub
 

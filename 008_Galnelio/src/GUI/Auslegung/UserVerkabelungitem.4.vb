@@ -70,9 +70,9 @@ Partial Class UserVerkabelungitem
 
             ' Each run is coloured once its handlers are wired. All runs start in the same
             ' m_Color.
-            .setFarbeWRbisDCTrennschalter(m_Color)
-            .setFarbeDCTrennschalterbisMV1(m_Color)
-            .setFarbeMV1bisPV(m_Color)
+            .zeichneWRtoDCKabel(m_Color)
+            .zeichneDCtoMV1Kabel(m_Color)
+            .zeichneMV1toPVKabel(m_Color)
         End With
 
     End Sub
@@ -137,12 +137,12 @@ Partial Class UserVerkabelungitem
             AddHandler .kabelLinie7.MouseEnter, AddressOf openVerkabelungYSteckerbisPV_MouseEnter
             AddHandler .kabelLinie7.MouseLeave, AddressOf openVerkabelungYSteckerbisPV_MouseLeave
 
-            .setFarbeWRbisDCTrennschalter(m_Color)
-            .setFarbeDCTrennschalterbisMV1(m_Color)
+            .zeichneWRtoDCKabel(m_Color)
+            .zeichneDCtoMV1Kabel(m_Color)
             ' The colour for the first MV to the Y-connector covers kabelLinie3 to kabelLinie5,
             ' and the next call colours kabelLinie7.
-            .setFarbeMV1bisYStecker(m_Color)
-            .setFarbeYSteckerbisPV(m_Color)
+            .zeichneMV1toYSteckerKabel(m_Color)
+            .zeichneYSteckerPVKabel(m_Color)
         End With
 
     End Sub
@@ -205,12 +205,12 @@ Partial Class UserVerkabelungitem
             AddHandler .kabelLinie7.MouseEnter, AddressOf openVerkabelungMV2bisPV_MouseEnter
             AddHandler .kabelLinie7.MouseLeave, AddressOf openVerkabelungMV2bisPV_MouseLeave
 
-            .setFarbeWRbisDCTrennschalter(m_Color)
-            .setFarbeDCTrennschalterbisMV1(m_Color)
-            .setFarbeMV1bisMV2(m_Color)
+            .zeichneWRtoDCKabel(m_Color)
+            .zeichneDCtoMV1Kabel(m_Color)
+            .zeichneMV1toMV2Kabel(m_Color)
             ' Four colour calls here match the four runs wired above. Any new run needs both its
             ' handlers and its own colour call.
-            .setFarbeMV2bisPV(m_Color)
+            .zeichneMV2toPVKabel(m_Color)
         End With
 
     End Sub

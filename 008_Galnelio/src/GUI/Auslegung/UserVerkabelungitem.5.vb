@@ -61,11 +61,11 @@ Partial Public Class UserVerkabelungitem
             AddHandler .picKabelStrecke5.MouseLeave, AddressOf openVerkabelungYSteckerbisPV_MouseLeave
 
             ' Kabel zeichnen
-            .zeichneWRtoDCFKabel(m_Color)
-            .zeichneDCFtoMV1Kabel(m_Color)
+            .zeichneWRtoDCKabel(m_Color)
+            .zeichneDCtoMV1Kabel(m_Color)
             .zeichneMV1toMV2Kabel(m_Color)
             .zeichneMV2toYSteckerKabel(m_Color)
-            .zeichneYSteckertoPVKabel(m_Color)
+            .zeichneYSteckerPVKabel(m_Color)
         End With
     End Sub
 
