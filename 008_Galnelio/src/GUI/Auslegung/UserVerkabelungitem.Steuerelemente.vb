@@ -28,6 +28,9 @@ Partial Public Class UserVerkabelungitem
     Friend WithEvents openVerkabelungMV1bisYStecker As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungMV1bisYStecker", .Visible = False}
     Friend WithEvents openInverkabelungMV1zuYStecker As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuYStecker", .Visible = False}
     Friend WithEvents openInverkabelungMV1zuMV1 As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuMV1", .Visible = False}
+    Friend WithEvents openVerkabelungMV1bisPV As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungMV1bisPV", .Visible = False}
+    Friend WithEvents openVerkabelungMV1bisMV2 As New Galnelio.Controls.PictureBox With {.Name = "openVerkabelungMV1bisMV2", .Visible = False}
+    Friend WithEvents openInverkabelungMV1zuPV As New Galnelio.Controls.PictureBox With {.Name = "openInverkabelungMV1zuPV", .Visible = False}
     Friend WithEvents labKabelInfo As New System.Windows.Forms.Label With {.Name = "labKabelInfo", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp1 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp1", .Visible = False, .AutoSize = True}
     Friend WithEvents m_infostrangMpp2 As New System.Windows.Forms.Label With {.Name = "m_infostrangMpp2", .Visible = False, .AutoSize = True}
