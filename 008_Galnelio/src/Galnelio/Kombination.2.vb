@@ -176,23 +176,23 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
 
             For I = 0 To arrAllKabelStrecken.Length - 1
                 mKabelStreckenListe = arrAllKabelStrecken(I)
-                arrStrecken = mKabelStreckenListe.ToArray
+                arrStrecken = mKabelStreckenListe.getKabelStreckenListen
 
                 For J As Integer = 0 To arrStrecken.Length - 1
                     mKabelStrecke = arrStrecken(J)
 
                     ' Only METERWARE sections count toward the length.
-                    If mKabelStrecke.strecke.Typ <> Galnelio.Typ.Strecke.METERWARE Then
+                    If mKabelStrecke.StreckenTyp <> Galnelio.Typ.Strecke.METERWARE Then
                         Continue For
                     End If
 
                     'Wenn der Nennquerschnitt übereinstimmt dann die länge dazu addieren aber nur, wenn meterware (nicht abschirmung bzw. aderndraht
-                    If p_Nennquerschnitt = mKabelStrecke.strecke.sqmm_Nenn Then
+                    If p_Nennquerschnitt = mKabelStrecke.Nennquerschnitt_mm2 Then
 
                         ' The count comes from the first list entry equal to the argument. An
                         ' argument not found in the list gives index -1, and the lookup throws.
                         ' Example: count 3 and a 12.5 m section gives 3 * 2 * 12.5 = 75.
-                        getKabellaengeVonKombination = getKabellaengeVonKombination + (m_arrVerschaltungenWieOft.Item(Me.m_arrVerschaltungen.IndexOf(p_mArrVerschaltungen)) * 2) * mKabelStrecke.laenge
+                        getKabellaengeVonKombination = getKabellaengeVonKombination + (m_arrVerschaltungenWieOft.Item(Me.m_arrVerschaltungen.IndexOf(p_mArrVerschaltungen)) * 2) * mKabelStrecke.EinfacheLaenge_m
                     End If
                 Next
             Next

@@ -78,18 +78,18 @@ Partial Public Class Kombination
 
             If m_arrVerschaltungen(index).Strang.StringKabelStrecken IsNot Nothing Then
                 For Each strecke As Global.Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Strang.StringKabelStrecken.Items
-                    For Each kabel As Global.PVscout.Artikel.KabelStrecke In strecke.Strecken
-                        If kabel.Typ = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
+                    For Each kabel As Global.PVscout.Artikel.KabelStrecke In strecke.getKabelStreckenListen
+                        If kabel.StreckenTyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             ' A connection lead is booked once per string, at its own length.
-                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString, kabel.Laenge, kabel, akkumulatoren), True)
-                        ElseIf kabel.Typ = Galnelio.Typ.Strecke.METERWARE Then
+                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString, kabel.EinfacheLaenge_m, kabel, akkumulatoren), True)
+                        ElseIf kabel.StreckenTyp = Galnelio.Typ.Strecke.METERWARE Then
                             ' Meter goods are booked as a quantity in meters with length 1. Each
                             ' string takes two runs, so 3 strings with Laenge 10 give 60.
-                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * 2 * kabel.Laenge, 1, kabel, akkumulatoren), True)
+                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * 2 * kabel.EinfacheLaenge_m, 1, kabel, akkumulatoren), True)
                         Else
                             ' Other run types are booked as pieces: two per string, each of length
                             ' Laenge.
-                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * 2, kabel.Laenge, kabel, akkumulatoren), True)
+                            addArtikelZuStueckliste(bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * 2, kabel.EinfacheLaenge_m, kabel, akkumulatoren), True)
                         End If
                     Next
                 Next
@@ -151,7 +151,7 @@ Partial Public Class Kombination
                     If buchse2 IsNot Nothing AndAlso buchse1 IsNot Nothing Then
                         ' Each cable run needs a plug and a socket at both ends. So 3 runs give a
                         ' count of 6 pairs.
-                        buchse = New Global.Datentypen.SteckerBuchse(buchse1, buchse2, kabel.PolX, kabel.Strecken.GetLength(0) * 2)
+                        buchse = New Global.Datentypen.SteckerBuchse(buchse1, buchse2, kabel.PolX, kabel.getKabelStreckenListen.GetLength(0) * 2)
                         If aktVerschaltung.Strang.KabelStreckeSteckerList Is Nothing Then
                             aktVerschaltung.Strang.KabelStreckeSteckerList = New Global.Datentypen.SteckerBuchseListe
                         End If
