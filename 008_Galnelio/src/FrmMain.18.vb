@@ -76,7 +76,7 @@ Partial Public Class FrmMain
             Dim c As Control = Nothing
             For Each c In p_ctrl
                 If TypeOf c Is IReloadable Then
-                    If c IsNot Nothing Then DirectCast(c, IReloadable).ResetInternalControls()
+                    If c IsNot Nothing Then DirectCast(c, IReloadable).ResetMe()
                     If c.Controls.Count > 0 Then resetMainFrame(c.Controls)
                 End If
             Next
