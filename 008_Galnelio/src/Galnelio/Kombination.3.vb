@@ -49,7 +49,7 @@ Partial Public Class Kombination
             ' the modules in the first string entry. It also uses the short-circuit current at
             ' maximum temperature times the number of string entries, both at 1000 irradiance.
             If Not m_arrVerschaltungen(index).kombiniererMPP Is Nothing And Not m_arrVerschaltungen(index).MppKabel Is Nothing Then
-                Dim freischalter As Artikel.Freischalter = ModPVscout.getDCFreischalterAusDB(CDbl(m_arrVerschaltungen(index).Modul.getLeerlaufspannung(Projekt.TemperaturMin, 1000D, False) * m_arrVerschaltungen(index).StringModule(0).Anzahl), CDbl(m_arrVerschaltungen(index).Modul.getKurzschlussstrom(Projekt.TemperaturMax, 1000D, False) * m_arrVerschaltungen(index).StringModule.Count), m_arrVerschaltungen(index).WR.Anzahl, False, True)
+                Dim freischalter As Artikel.Freischalter = ModPVscout.getDCFreischalterAusDB(CDbl(m_arrVerschaltungen(index).Modul.getUoc_V(Projekt.TemperaturMin, 1000D, False) * m_arrVerschaltungen(index).StringModule(0).Anzahl), CDbl(m_arrVerschaltungen(index).Modul.getIsc_A(Projekt.TemperaturMax, 1000D, False) * m_arrVerschaltungen(index).StringModule.Count), m_arrVerschaltungen(index).WR.Anzahl, False, True)
                 If freischalter IsNot Nothing Then
                     freischalterVorhanden = True
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * m_arrVerschaltungen(index).WR.Anzahl, 1, freischalter.Zubehoer.Artikel, akkumulatoren), True)
