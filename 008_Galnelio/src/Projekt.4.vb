@@ -1,4 +1,4 @@
-Imports System.Xml.Serialization
+﻿Imports System.Xml.Serialization
 Imports PVscout.Typ
 Imports Galnelio.Kontakt
 Imports PVscout.Dachzeichnung
@@ -279,6 +279,7 @@ Partial Public Class Projekt
         End Get
         Set(ByVal value As Decimal)
             m_AbstandZurMeeresKueste = value
+            If m_Standort IsNot Nothing Then m_Standort.Kuestenentfernung_km = value
         End Set
     End Property
 
@@ -320,6 +321,7 @@ Partial Public Class Projekt
         End Get
         Set(ByVal value As Galnelio.Standort.Standort)
             m_Standort = value
+            If m_Standort IsNot Nothing Then m_Standort.Kuestenentfernung_km = m_AbstandZurMeeresKueste
         End Set
     End Property
 

@@ -4,6 +4,9 @@ Imports System.Globalization
 Namespace Galnelio.Standort
     Partial Public Class Standort
 
+        ''' <summary>Die Entfernung zur Meeresküste in km, wie das Projekt sie hält (Projekt.Kuestenabstand).</summary>
+        Public Property Kuestenentfernung_km As Decimal
+
         ''' <summary>Gewicht einer Protokollzeile.</summary>
         Private Enum LogLevel
             Focus = 0
