@@ -79,7 +79,7 @@ Partial Public Module ModPVscout
 			g_projekt.Standort = New Galnelio.Standort.Standort(getStandortDatenpfad(), CStr(p_kompletteStandortId), CStr(p_filname), "UNREADABLE_VALUE", "UNREADABLE_VALUE")
 			g_projekt.Windlastzone = g_projekt.Standort.Windlastzone
 			g_projekt.Schneelastzone = g_projekt.Standort.Schneelastzone
-			g_projekt.Gelaendekategorie = StandardGelaendekategorie()
+			g_projekt.Gelaendekategorie = getDefaultGelaendekategorie()
 		Else
 			If g_projekt.Standortdaten IsNot Nothing Then
 				If g_projekt.Standortdaten.Kennung <> String.Empty Then
@@ -99,7 +99,7 @@ Partial Public Module ModPVscout
 				g_projekt.Windlastzone = g_projekt.Standort.Windlastzone
 				g_projekt.Schneelastzone = g_projekt.Standort.Schneelastzone
 				' Changing the location overwrites any zones or terrain category chosen by hand.
-				g_projekt.Gelaendekategorie = StandardGelaendekategorie()
+				g_projekt.Gelaendekategorie = getDefaultGelaendekategorie()
 
 				If g_projekt IsNot Nothing Then
 					If g_projekt.Dachflaechen IsNot Nothing Then
