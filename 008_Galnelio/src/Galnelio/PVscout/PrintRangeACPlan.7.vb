@@ -98,7 +98,7 @@ Partial Public Class PrintRangeACPlan
                 ' Farbe without a border.
                 If ProjektVariablen.getCurrentProjektvariablen.ACPlan.druckeOutlineText Then
                     Me.DruckeText(Me.BaseForm, unterverteilungsstring, fontinfobox, rect, Galnelio.Druck.PrintEngine.Alignment.spalterechts)
-                    Me.BaseForm.DruckeRechteck(m_Druck_ACAnschlussplan_PenBlack, New Rectangle(rect.X, rect.Y, rect.Width, rect.Height))
+                    Me.BaseForm.DruckeRechteck(m_Druck_ACAnschlussplan_Pen, New Rectangle(rect.X, rect.Y, rect.Width, rect.Height))
 
                 Else
                     Me.DruckeText(Me.BaseForm, unterverteilungsstring, fontinfobox, Farbe, rect, Galnelio.Druck.PrintEngine.Alignment.spalterechts)
