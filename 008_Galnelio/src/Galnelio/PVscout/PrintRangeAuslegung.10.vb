@@ -60,7 +60,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung.Modulverteiler2 Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler2.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler2.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -107,7 +107,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung.Modulverteiler1 Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler1.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler1.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -121,7 +121,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler1.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler1.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -218,7 +218,7 @@ Partial Public Class PrintRangeAuslegung
 
         If Not p_obj Is Nothing Then
             If Not p_obj.Datenquelle Is Nothing Then
-                If p_obj.Count > 0 Then
+                If p_obj.Anzahl > 0 Then
                     result = True
                 End If
             End If
@@ -236,7 +236,7 @@ Partial Public Class PrintRangeAuslegung
 
         If Not p_obj Is Nothing Then
             If Not p_obj.Datenquelle Is Nothing Then
-                If p_obj.Count > 0 Then
+                If p_obj.Anzahl > 0 Then
                     result = True
                 End If
             End If

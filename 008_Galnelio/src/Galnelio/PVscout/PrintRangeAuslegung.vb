@@ -128,8 +128,8 @@ Partial Public Class PrintRangeAuslegung
     Private Function getAnzahlDCFreischalterVonVerschaltung(ByVal p_verschlatung As Verschaltung) As Integer
         ' With no circuit or no DC switches the function ends without Return, which yields the
         ' Integer default 0.
-        If p_verschlatung IsNot Nothing AndAlso p_verschlatung.DCFreischalter IsNot Nothing AndAlso p_verschlatung.DCFreischalter.Count > 0 Then
-            Return p_verschlatung.DCFreischalter.Count
+        If p_verschlatung IsNot Nothing AndAlso p_verschlatung.DCFreischalter IsNot Nothing AndAlso p_verschlatung.DCFreischalter.Anzahl > 0 Then
+            Return p_verschlatung.DCFreischalter.Anzahl
         End If
     End Function
 
