@@ -43,7 +43,7 @@ Partial Public Class PrintRangeAuslegung
         p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(_Wechselrichter.NennleistungAC / 1000D)) & " " & Me.PrintEngine.getText("strUEinheitkWp"), Labelwidth, "", 0)
 
         ' Multiplied by 100, so 0.965 prints as 96.5.
-        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(_Wechselrichter.Wirkungsgrad * 100D)) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
+        p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), Galnelio.Helper.Format.Format2Dezimal(CDbl(_Wechselrichter.EtaEuro_Absolute * 100D)) & " " & Me.PrintEngine.getText("strUEinheitKWp"), Labelwidth, "", 0)
 
         p_printingArea = doPrintKeyValueUnit(p_printingArea, Me.PrintEngine.getText(""), "" & CStr(_Wechselrichter.AnzahlMPPTracker), Labelwidth, "", 0)
 

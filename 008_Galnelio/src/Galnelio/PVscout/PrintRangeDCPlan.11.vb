@@ -402,7 +402,7 @@ Namespace Galnelio.PVscout
 
             For Each p_Anschlussklemme In p_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen
                 If p_Anschlussklemme Is Nothing Then Continue For
-                If p_Anschlussklemme.AnzStrings > 0 Then
+                If p_Anschlussklemme.AnzahlStrings > 0 Then
                     Dim anzloop As Int32 = 0
                     ' The body runs exactly twice (anzloop 0 and 1), so a terminal never takes
                     ' more than two start points, whatever its string count.
