@@ -300,7 +300,7 @@ Namespace Galnelio.PVscout
             ' cross-section below is not rounded.
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.GetText(""), _
                                            Helper.Formatierer.FormatiereWertMitEinheit( _
-                                               Math.Round(CDec(p_kabelstrecke.Laenge)), _
+                                               Math.Round(CDec(p_kabelstrecke.EinfacheLaenge_m)), _
                                                "", _
                                                PrintEngine.GetText("")), _
                                            indend, _
@@ -309,7 +309,7 @@ Namespace Galnelio.PVscout
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.GetText(""), _
                                            Helper.Formatierer.FormatiereWertMitEinheit( _
-                                               CDec(p_kabelstrecke.Querschnitt), _
+                                               CDec(p_kabelstrecke.Nennquerschnitt_mm2), _
                                                "", _
                                                PrintEngine.GetText("")), _
                                            indend, _
