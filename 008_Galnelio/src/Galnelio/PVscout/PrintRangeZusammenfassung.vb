@@ -291,7 +291,7 @@ Namespace Galnelio.PVscout
                 Return False
             End If
 
-            If g_projekt.Kombination.getKomponente(0) Is Nothing Then
+            If g_projekt.Kombination.getKombination(0) Is Nothing Then
                 Return False
             End If
 
