@@ -154,8 +154,8 @@ Partial Public Class PrintRangeAuslegung
                             '-----
                             ' nur wenn die der Starngliste gesetzet wurde können wir die ganze Verkabelung ermitteln
                             '-----
-                            If .Strangliste IsNot Nothing Then
-                                For Each uStrang As Galnelio.Auslegung.Verkabelung.StreckeList In .Strangliste.ToArray()
+                            If .getStreckenlisten() IsNot Nothing Then
+                                For Each uStrang As Galnelio.Auslegung.Verkabelung.StreckeList In .getStreckenlisten().ToArray()
 
                                     For Each verkabeleStrecke As KabelStrecke In uStrang.Strecken
                                         ' Only routes not yet in the scratch list add lines: 1
