@@ -82,9 +82,9 @@ Partial Public Class PrintRangeAuslegung
                     ' throws an InvalidCastException.
                     For Each kabelstrecke As KabelStrecke In kabelstrecken
                         ' Anschlussleitung ... ?
-                        If kabelstrecke.GruppeTyp = Strecke.ANSCHLUSSLEITUNG Then
+                        If kabelstrecke.StreckenTyp = Strecke.ANSCHLUSSLEITUNG Then
                             '.. Stecker ...
-                            If kabelstrecke.SteckerTyp = Stecker.STECKER Then
+                            If kabelstrecke.Stecker = Stecker.STECKER Then
                                 anzahlStraenge += 1
                             End If
                         Else
@@ -162,9 +162,9 @@ Partial Public Class PrintRangeAuslegung
                     ' Same counting rule as for MV2, applied to the sections of MV1.
                     For Each kabelstrecke As KabelStrecke In kabelstrecken
                         ' Anschlussleitung ... ?
-                        If kabelstrecke.GruppeTyp = Strecke.ANSCHLUSSLEITUNG Then
+                        If kabelstrecke.StreckenTyp = Strecke.ANSCHLUSSLEITUNG Then
                             '.. Stecker ...
-                            If kabelstrecke.SteckerTyp = Stecker.STECKER Then
+                            If kabelstrecke.Stecker = Stecker.STECKER Then
                                 anzahlStraenge += 1
                             End If
                         Else
