@@ -210,14 +210,14 @@ Partial Public Class PrintRangeAuslegung
     End Function
 
     ''' <summary>
-    ''' True only when the distributor exists, has a Datenquelle and holds at least one entry. An
+    ''' True only when the distributor exists, has an article and holds at least one entry. An
     ''' empty distributor counts as not present.
     ''' </summary>
     Private Function Modulverteilerexist(ByVal p_obj As Stufe.Modulverteiler) As Boolean
         Dim result As Boolean = False
 
         If Not p_obj Is Nothing Then
-            If Not p_obj.Datenquelle Is Nothing Then
+            If Not p_obj.Modulverteiler Is Nothing Then
                 If p_obj.Anzahl > 0 Then
                     result = True
                 End If
@@ -229,13 +229,13 @@ Partial Public Class PrintRangeAuslegung
 
     ''' <summary>
     ''' Same rule as Modulverteilerexist: an isolator switch counts as present only if it has a
-    ''' Datenquelle and Count &gt; 0.
+    ''' article and Anzahl &gt; 0.
     ''' </summary>
     Private Function Freischalterexist(ByVal p_obj As Stufe.Freischalter) As Boolean
         Dim result As Boolean = False
 
         If Not p_obj Is Nothing Then
-            If Not p_obj.Datenquelle Is Nothing Then
+            If Not p_obj.Freischalter Is Nothing Then
                 If p_obj.Anzahl > 0 Then
                     result = True
                 End If
