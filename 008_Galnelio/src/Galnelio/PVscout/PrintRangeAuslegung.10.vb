@@ -60,7 +60,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung.Modulverteiler2 Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler2.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler2.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -82,9 +82,9 @@ Partial Public Class PrintRangeAuslegung
                     ' throws an InvalidCastException.
                     For Each kabelstrecke As KabelStrecke In kabelstrecken
                         ' Anschlussleitung ... ?
-                        If kabelstrecke.GruppeTyp = Strecke.ANSCHLUSSLEITUNG Then
+                        If kabelstrecke.StreckenTyp = Strecke.ANSCHLUSSLEITUNG Then
                             '.. Stecker ...
-                            If kabelstrecke.SteckerTyp = Stecker.STECKER Then
+                            If kabelstrecke.Stecker = Stecker.STECKER Then
                                 anzahlStraenge += 1
                             End If
                         Else
@@ -107,7 +107,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung.Modulverteiler1 Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler1.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler1.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -121,7 +121,7 @@ Partial Public Class PrintRangeAuslegung
         Dim anzahlStraenge As Integer = 0
 
         If Not p_verschaltung Is Nothing Then
-            anzahlStraenge = p_verschaltung.Modulverteiler1.Count
+            anzahlStraenge = p_verschaltung.Modulverteiler1.Anzahl
         End If
 
         Me.zeichneVerkablungsAnzahlStraenge(-breiteModulverteiler_mm / 2, anzahlStraenge)
@@ -162,9 +162,9 @@ Partial Public Class PrintRangeAuslegung
                     ' Same counting rule as for MV2, applied to the sections of MV1.
                     For Each kabelstrecke As KabelStrecke In kabelstrecken
                         ' Anschlussleitung ... ?
-                        If kabelstrecke.GruppeTyp = Strecke.ANSCHLUSSLEITUNG Then
+                        If kabelstrecke.StreckenTyp = Strecke.ANSCHLUSSLEITUNG Then
                             '.. Stecker ...
-                            If kabelstrecke.SteckerTyp = Stecker.STECKER Then
+                            If kabelstrecke.Stecker = Stecker.STECKER Then
                                 anzahlStraenge += 1
                             End If
                         Else
@@ -210,15 +210,15 @@ Partial Public Class PrintRangeAuslegung
     End Function
 
     ''' <summary>
-    ''' True only when the distributor exists, has a Datenquelle and holds at least one entry. An
+    ''' True only when the distributor exists, has an article and holds at least one entry. An
     ''' empty distributor counts as not present.
     ''' </summary>
     Private Function Modulverteilerexist(ByVal p_obj As Stufe.Modulverteiler) As Boolean
         Dim result As Boolean = False
 
         If Not p_obj Is Nothing Then
-            If Not p_obj.Datenquelle Is Nothing Then
-                If p_obj.Count > 0 Then
+            If Not p_obj.Modulverteiler Is Nothing Then
+                If p_obj.Anzahl > 0 Then
                     result = True
                 End If
             End If
@@ -229,14 +229,14 @@ Partial Public Class PrintRangeAuslegung
 
     ''' <summary>
     ''' Same rule as Modulverteilerexist: an isolator switch counts as present only if it has a
-    ''' Datenquelle and Count &gt; 0.
+    ''' article and Anzahl &gt; 0.
     ''' </summary>
     Private Function Freischalterexist(ByVal p_obj As Stufe.Freischalter) As Boolean
         Dim result As Boolean = False
 
         If Not p_obj Is Nothing Then
-            If Not p_obj.Datenquelle Is Nothing Then
-                If p_obj.Count > 0 Then
+            If Not p_obj.Freischalter Is Nothing Then
+                If p_obj.Anzahl > 0 Then
                     result = True
                 End If
             End If
