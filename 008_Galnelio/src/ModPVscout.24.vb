@@ -340,10 +340,80 @@ Partial Public Module ModPVscout
     End Sub
 
     Private Sub g_dlgMain_SetzeEinstellungenStuecklistenExport(ByVal sender As Object, ByVal e As Object)
-        setEinstellungenFuerStandortVorschlag(sender, e, "")
+        zeigeProgrammEinstellungenAn(sender, e, "")
     End Sub
 
 #End Region
+
+#End Region
+
+#Region "Hilfen der Dialoge (aus den Aufrufern geschrieben)"
+
+    ' Written from its callers: a dialog opened from the main window is centred over it ...
+    Private Sub aendereForm(ByVal p_Form As Object, ByVal p_Dialog As Form)
+        p_Dialog.StartPosition = FormStartPosition.CenterParent
+    End Sub
+
+    ' ... and the main window is active again after the dialog closed.
+    Private Sub stelleFormWiederHer(ByVal p_Form As Object, ByVal p_Dialog As Form)
+        CType(p_Form, Form).Activate()
+    End Sub
+
+    ' Written from its callers: the settings just read back are shown by redrawing the main window.
+    Private Sub uebernehmeProgrammeinstellungen()
+        If g_dlgMain IsNot Nothing Then g_dlgMain.Refresh()
+    End Sub
+
+    ' Written from its callers: in network mode the user's data files are copied to the central folder ...
+    Private Sub synchronisiereAnwenderdaten()
+        Dim l_Ziel As String = getSourcePathForDatabase()
+        If String.IsNullOrEmpty(l_Ziel) OrElse Not Directory.Exists(l_Ziel) Then Return
+        For Each l_Datei As String In Directory.GetFiles(getPfadAnwenderDatenInklDirectorySeparatorChar(True))
+            File.Copy(l_Datei, Path.Combine(l_Ziel, Path.GetFileName(l_Datei)), True)
+        Next
+    End Sub
+
+    ' ... and the databases are read again from there.
+    Private Sub aktualisiereNetzwerkdaten()
+        reloadDatenbanken()
+    End Sub
+
+    ' Written from its callers: the licence the update dialog checks is the program's licence file.
+    Private Function setLicensing() As Galnelio.Lizenz.Lizenz
+        Return ModMelvaToLizenz.getLicense()
+    End Function
+
+    ' Written from its callers: the update server's addresses are the program's one server setting.
+    Private Function getWebAdressen() As String
+        Return getAktivierungsAdresse()
+    End Function
+
+    Private Function getProxyWebAdresse() As String
+        Return getAktivierungsAdresse()
+    End Function
+
+    Private Function getDatenbankWebAdresse() As String
+        Return getAktivierungsAdresse()
+    End Function
+
+    Private Function getStandortWebAdresse() As String
+        Return getAktivierungsAdresse()
+    End Function
+
+    Private Function ermittleProgrammVersion() As String
+        Return CStr(GetProductVersion())
+    End Function
+
+    ' Written from its callers: after an update the main window is drawn again with the project's document number.
+    Private Sub aktualisiereFormularUndZeichnungen(ByVal p_Form As Form, ByVal p_Doknummer As Object)
+        p_Form.Refresh()
+    End Sub
+
+    ' Written from its callers: the downloaded setup is started and the program ends.
+    Private Sub StarteDasSetupUndBeendeumProgramm(ByVal p_pathUndName As Object)
+        Process.Start(CStr(p_pathUndName))
+        Application.Exit()
+    End Sub
 
 #End Region
 

@@ -74,6 +74,13 @@ Partial Public Class Projekt
     Public Property VerschattungBerechnet As Boolean
     Public Property g_gk As Boolean
 
+    ' Written from its callers (UserStandort.2.vb saveGK): whether the site lies on an island or on the coast.
+    Public Class Standortlage
+        Public Property istAktiv As Boolean
+    End Class
+    Public Property g_Insel As New Standortlage
+    Public Property g_Kueste As New Standortlage
+
     ''' <summary>Die Ballastberechnung des Velterex-Gestells.</summary>
     Public Property VelterexBallastBerechnet As Boolean
     Public Property VelterexFlaechenlast As Decimal

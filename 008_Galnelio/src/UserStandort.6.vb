@@ -6,7 +6,7 @@ Partial Public Class UserStandort
     ''' <summary>
     ''' Applies the first terrain category of the site's country when this picture option button
     ''' ends up selected. The sender must be a RadioButtonPicture, or the cast throws
-    ''' InvalidCastException. The sender is passed on unchanged to pGelaendekategorieChanged.
+    ''' InvalidCastException. The sender is passed on unchanged to changeGelaendekategorie.
     ''' </summary>
     Private Sub pGelaendeKategorie1_Click(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -20,49 +20,49 @@ Partial Public Class UserStandort
             Select Case Me.Standort.Land.Gelaendekategorie(0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_0)
 
             End Select
 
@@ -85,49 +85,49 @@ Partial Public Class UserStandort
             Select Case Me.Standort.Land.Gelaendekategorie(0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_0)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GB_0)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_1)
 
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT
-                    pGelaendekategorieChanged(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_1)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_1)
 
             End Select
 

@@ -92,11 +92,11 @@ Partial Class UserStandort
                     Case 1
                         changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_0)
                     Case 2
-                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_1)
-                    Case 3
                         changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_2)
-                    Case 4
+                    Case 3
                         changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_3)
+                    Case 4
+                        changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
                     Case 5
                         changeGelaendekategorie(sender, Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
                     Case -1, 0

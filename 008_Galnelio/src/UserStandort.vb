@@ -73,9 +73,9 @@ Partial Public Class UserStandort
         raiseBenutzerHNN()
         suppressRaiseNextChanged = False
 
-        ' Raised after the HNN step, so listeners get the country and both load zones after that
+        ' Raised after the HNN step, so listeners get the manual-entry switch and both load zones after that
         ' step has run. Each zone is read with 0.0 as the argument.
-        RaiseEvent LasteingabeChanged(Me, getLand(), txtSchneelastzone.getValueAsDouble(0.0), txtWindlastzone.getValueAsDouble(0.0))
+        RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtSchneelastzone.getValueAsDouble(0.0), txtWindlastzone.getValueAsDouble(0.0))
 
         m_raiseBenutzerHnn = False
 

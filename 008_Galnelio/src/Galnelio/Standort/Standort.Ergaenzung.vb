@@ -7,6 +7,9 @@ Namespace Galnelio.Standort
         ''' <summary>Die Entfernung zur Meeresküste in km, wie das Projekt sie hält (Projekt.Kuestenabstand).</summary>
         Public Property Kuestenentfernung_km As Decimal
 
+        ' Written from its callers (UserStandort.2.vb saveGK): whether the terrain category was set by hand.
+        Public Property GK_manuell As Boolean
+
         ''' <summary>Gewicht einer Protokollzeile.</summary>
         Private Enum LogLevel
             Focus = 0

@@ -28,6 +28,18 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
+        ' Written from its callers (Galnelio/UserStandort.2.vb): the entry p_Index of the country list
+        ' that holds the category (index 0 is the country's unknown entry).
+        Public Shared Function Unbekannt(ByVal p_gk As Gelaendekategorie, ByVal p_Index As Integer) As Gelaendekategorie
+            For Each l_Liste As Gelaendekategorie() In {getGelaendekategorienDE(), getGelaendekategorienIT(), getGelaendekategorienFR(), getGelaendekategorienES(), _
+                                                        getGelaendekategorienGB(), getGelaendekategorienCZ(), getGelaendekategorienEUR(), getGelaendekategorienTR(), _
+                                                        getGelaendekategorienAT(), getGelaendekategorienCH(), getGelaendekategorienPL(), getGelaendekategorienBE(), _
+                                                        getGelaendekategorienNL(), getGelaendekategorienLI(), getGelaendekategorienSK(), getGelaendekategorienGR()}
+                If Array.IndexOf(l_Liste, p_gk) >= 0 Then Return l_Liste(p_Index)
+            Next
+            Return Nothing
+        End Function
+
     End Class
 
 End Namespace

@@ -1,0 +1,117 @@
+Partial Public Class FrmAnwenderdaten
+
+    ' Written from its caller (ModPVscout.24.vb g_dlgMain_SetzeAnwenderdaten): the dialog starts
+    ' with the project's user data and hands back each field under the name the caller reads.
+    Private m_Anwenderdaten As Galnelio.Kontakt.Anwenderdaten
+
+    Public Sub New(ByVal p_Owner As Object, ByVal p_Titel As String, ByVal p_Anwenderdaten As Galnelio.Kontakt.Anwenderdaten)
+        InitializeComponent()
+        m_Anwenderdaten = If(p_Anwenderdaten, New Galnelio.Kontakt.Anwenderdaten)
+        m_bmp = m_Anwenderdaten.Logo
+    End Sub
+
+    Public ReadOnly Property Anwendername As String
+        Get
+            Return m_Anwenderdaten.Ansprechpartner
+        End Get
+    End Property
+
+    Public ReadOnly Property Unternehmen As String
+        Get
+            Return m_Anwenderdaten.Name
+        End Get
+    End Property
+
+    Public ReadOnly Property Abteilung As String
+        Get
+            Return m_Anwenderdaten.Name2
+        End Get
+    End Property
+
+    Public ReadOnly Property Strasse As String
+        Get
+            Return m_Anwenderdaten.Strasse
+        End Get
+    End Property
+
+    Public ReadOnly Property Postleitzahl As String
+        Get
+            Return m_Anwenderdaten.Postleitzahl
+        End Get
+    End Property
+
+    Public ReadOnly Property Ort As String
+        Get
+            Return m_Anwenderdaten.Ort
+        End Get
+    End Property
+
+    Public ReadOnly Property Email As String
+        Get
+            Return m_Anwenderdaten.Email
+        End Get
+    End Property
+
+    Public ReadOnly Property Fax As String
+        Get
+            Return m_Anwenderdaten.Fax
+        End Get
+    End Property
+
+    Public ReadOnly Property Internetadresse As String
+        Get
+            Return m_Anwenderdaten.Internet
+        End Get
+    End Property
+
+    Public ReadOnly Property Ustd_Idnummer As String
+        Get
+            Return m_Anwenderdaten.UStID
+        End Get
+    End Property
+
+    Public ReadOnly Property BIC As String
+        Get
+            Return m_Anwenderdaten.BIC
+        End Get
+    End Property
+
+    Public ReadOnly Property IBAN As String
+        Get
+            Return m_Anwenderdaten.IBAN
+        End Get
+    End Property
+
+    Public ReadOnly Property Bankinstitut As String
+        Get
+            Return m_Anwenderdaten.NameDerBank
+        End Get
+    End Property
+
+    Public ReadOnly Property Logo As Bitmap
+        Get
+            Return m_bmp
+        End Get
+    End Property
+
+    Public ReadOnly Property Land As String
+        Get
+            Return m_Anwenderdaten.Land
+        End Get
+    End Property
+
+    ' Fields that Anwenderdaten does not hold (see its constructor): held here, empty until set.
+    Public Property Rechtsform As String
+    Public Property Kreis As String
+    Public Property Geschaeftsfuehrer As String
+    Public Property Landstrasse As String
+    Public Property Landpostleitzahl As String
+    Public Property Landort As String
+    Public Property Kopfzeile As String
+    Public Property Kopflogogroesse As String
+    Public Property Textformgroesse As String
+    Public Property Fusszeile As String
+    Public Property Fusslogogroesse As String
+    Public Property Dachplan1_Skalierung As String
+
+End Class

@@ -1,0 +1,57 @@
+Imports Galnelio.Controls
+
+Partial Public Class UserStandort
+
+    ' Written from its callers (UserStandort.2/.6/.7, Galnelio/UserStandort.2): the location the
+    ' screen shows, taken from the project whenever its values are written onto the screen.
+    Public Property Standort As Object
+
+    ' Written from its callers (SaveMe): True while raiseBenutzerHNN runs.
+    Private suppressRaiseNextChanged As Boolean
+
+    ' Written from its callers (setOrtstyp in userStandort1_OrtChanged): the full ID of the chosen place.
+    Private m_Ortstyp As String
+
+    ' Written from its callers: the project's location values written onto the screen (the
+    ' callback handed out with StandortdatenHolen, LieferantChanged and OrtChanged).
+    Public Sub schreibeWerteAufGUI(ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
+        If p_Projekt Is Nothing Then Return
+        Me.Standort = p_Projekt.Standort
+        schreibeZonenWerte(p_Projekt, p_refreshComboBox)
+    End Sub
+
+    ' Written from its callers: the entered height is reported as the user's height.
+    Private Sub raiseBenutzerHNN()
+        schreibeBenutzHNN(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub setOrtstyp(ByVal p_kompletteStandortID As String)
+        m_Ortstyp = p_kompletteStandortID
+    End Sub
+
+    ' Written from its callers (setDeaktiv): the screen's values are stored in the project.
+    Private Sub speichern()
+        saveGK()
+    End Sub
+
+    ' Written from its callers: status entries go to the main window's status monitor.
+    Private Sub addStatusObjekt(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        If ModPVscout.g_dlgMain IsNot Nothing Then ModPVscout.g_dlgMain.addMessage(p_obj)
+    End Sub
+
+    Private Sub removeStatusObjekt(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
+        If ModPVscout.g_dlgMain IsNot Nothing Then ModPVscout.g_dlgMain.removeMessage(p_obj)
+    End Sub
+
+    ' Written from its callers (ResetMe): the screen's sub pages.
+    Private ReadOnly Property XtraTabControlMain As Control.ControlCollection
+        Get
+            Return Me.Controls
+        End Get
+    End Property
+
+    Private Sub resetControl(ByVal p_Ctrl As Control)
+        DirectCast(p_Ctrl, IReloadable).ResetMe()
+    End Sub
+
+End Class
