@@ -83,7 +83,7 @@ Partial Public Class FrmAnsprechpartner
 		p_listView.HeaderStyle = Windows.Forms.ColumnHeaderStyle.Clickable
 		p_listView.MultiSelect = False
 		p_listView.View = Windows.Forms.View.Details
-		p_listView.Font = CType(FontConstants.ListViewFont, Font)
+		p_listView.Font = CType(Style.Font.ListView.getListViewFont(), Font)
 		p_listView.Clear()
 
 		' Column widths are in 36ths of the list width, but the six columns add up to 42 units.

@@ -43,12 +43,12 @@ Partial Public Class FrmAnsprechpartner
             m_AnsprechpartnerListe = New List(Of Ansprechpartner)
         End If
 
-        ansprechpartner = aktualisiereAnsprechpartnerAusEingabemaske()
+        ansprechpartner = getBenutzerAnsprechpartnerVonGUI()
 
         ' An entry reported as existing leaves here with the save message, before the list is
         ' changed or written.
         If testeObAnsprechpartnerSchonVorhandenIst(ansprechpartner, False) Then
-            Call showSaveSuccessful(Translation.Language.Translation.getTranslation("Neuen Ansprechpartner hinzugefügt."))
+            Call setStatus(Galnelio.Language.Translation.getTranslation("Neuen Ansprechpartner hinzugefügt."))
             Exit Sub
         End If
         If ansprechpartner Is Nothing Then
@@ -80,11 +80,11 @@ Partial Public Class FrmAnsprechpartner
         ' the already updated list.
         RaiseEvent SchreibeAnsprechpartnerListeInBenutzerDatenbank(Me, m_AnsprechpartnerListe)
 
-        schreibeAnsprechpartnerInModulIntern(Nothing)
+        schreibeWerte(Nothing)
 
         userRegisterkarten.selectRegisterkarte("")
 
-        Call ImportAnsprechpartnerListeInTable()
+        Call fillListViews()
 
     End Sub
 
@@ -172,12 +172,12 @@ Partial Public Class FrmAnsprechpartner
 
 #Region "buttons to close the page etc."
     Private Sub buNew2Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buNew2Close.Click
-        uebernehmeAnsprechpartner(Nothing)
+        RaiseEvent uebernehmeAnsprechpartner(Me, Nothing)
         closeWithoutSaving()
     End Sub
 
     Private Sub buReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buReset.Click
-        schreibeAnsprechpartnerInModulIntern(Nothing)
+        schreibeWerte(Nothing)
     End Sub
 
     Private Sub buCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buCopy.Click
@@ -218,10 +218,10 @@ Partial Public Class FrmAnsprechpartner
 
                     If m_AnsprechpartnerListe IsNot Nothing Then
                         RaiseEvent SchreibeAnsprechpartnerListeInBenutzerDatenbank(Me, m_AnsprechpartnerListe)
-                        setStatus(m_toString & "")
+                        setStatus(m_toString(""))
                     End If
 
-                    Call ImportAnsprechpartnerListeInTable()
+                    Call fillListViews()
 
                     ' Leaving here is required because the list was extended inside its own For
                     ' Each, and continuing that loop would throw on the changed collection. Only

@@ -20,9 +20,9 @@ Partial Public Class FrmKundendaten
                 Me.mbIban.Text = .m_Iban
                 Me.tbOrtFirma.Text = .Ort
                 Me.tbEmail.Text = .Email
-                Me.mbTelefon1.Text = .m_Telefon1
-                Me.mbTelefon2.Text = .m_Telefon2
-                Me.TextBoxLaenderKurzel.Text = .m_LaenderKurzel
+                Me.mbTelefon1.Text = .Telefon
+                Me.mbTelefon2.Text = .Mobil
+                Me.TextBoxLaenderKurzel.Text = .LandISO
                 Me.mbBic.Text = .m_Bic
                 Me.mbKundennummer.Text = p_Kontakt.Kundennummer
 

@@ -41,7 +41,7 @@ Partial Public Class FrmKundendaten
 
                 RaiseEvent schreibeKundendatenInBenutzerDatenbank(Me, vKundendaten)
 
-                setStatus(m_toString + ".SaveInPdf()...")
+                setStatus(m_toString("") + ".SaveInPdf()...")
 
             Else
                 ' Remove the old entry before adding the edited one so the list keeps a single

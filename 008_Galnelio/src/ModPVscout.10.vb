@@ -71,7 +71,7 @@ Partial Public Module ModPVscout
         g_dlgMain.AddOwnedForm(dlgAnsprechpartner)
         ' r_Ansprechpartner stays unchanged unless the user confirms with OK.
         If dlgAnsprechpartner.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            r_Ansprechpartner = dlgAnsprechpartner.ausgewaehlteAdresse
+            r_Ansprechpartner = dlgAnsprechpartner.getBenutzerAnsprechpartnerByDialogResultOK()
         End If
         g_dlgMain.RemoveOwnedForm(dlgAnsprechpartner)
         RemoveHandler dlgAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
@@ -182,7 +182,7 @@ Partial Public Module ModPVscout
         If OpenProject() Then
             p_func(g_dlgMain.Bereiche)
         End If
-        g_dlgMain.navRegisterkarten.SelectID("Fehler beim Speichern", False)
+        g_dlgMain.navRegisterkarten.SelectedID = "Fehler beim Speichern"
         load = False
     End Sub
 
@@ -237,5 +237,18 @@ Partial Public Module ModPVscout
         ' g_projekt must be set before this is called.
         Return g_projekt.getName
     End Function
+
+    ' Written from its callers: a navigation step chosen shows its screen in the main window.
+    Private Sub G_dlgMain_NeueAuswahl(ByVal p_selectedID As Object)
+        g_dlgMain.ShowUserCtrl(CStr(p_selectedID), False)
+    End Sub
+
+    ' Written from its callers (SaveProjektAktuelitaet): the last call named in the save question.
+    Dim qstrLetzterAufruf As String = String.Empty
+
+    ' Written from its callers (neuesProjektAnlegen): the main window is drawn again for the new project.
+    Private Sub g_neuesProjektNeuLaden()
+        If g_dlgMain IsNot Nothing Then g_dlgMain.Refresh()
+    End Sub
 
 End Module

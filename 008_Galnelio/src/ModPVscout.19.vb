@@ -326,9 +326,9 @@ Partial Module ModPVscout
         g_projekt.setLieferant(g_projekt.Standort.Lieferant)
 
         ' This runs before the GUI update below so that the update sees the chosen file.
-        UHoleStandortErzeugeDateinamenAnhandVonLandLieferant(p_kompletteStandortId, func, p_land, pDateiname, p_lieferant, False)
+        setzeStandort(p_kompletteStandortId, func, p_land, pDateiname, p_lieferant, False)
 
-        aktualisiereStandortAufGui(func, g_projekt, False)
+        HinweisStandortBerechnung(func, g_projekt, False)
     End Sub
 
     Private Sub g_dlgMain_UserStandort_schreibeWerteAufGui(ByVal sender As Object, ByVal p_kompletteStandortId As Object, ByVal func As Object, ByVal land As Object, ByVal p_func As Object)
@@ -336,7 +336,7 @@ Partial Module ModPVscout
         Dim _liste As List(Of Lieferant) = Nothing
         _liste = getLieferantenVonEinerKonplettenID(p_kompletteStandortId)
 
-        aktualisiereStandortAufGui(func, g_projekt, False)
+        HinweisStandortBerechnung(func, g_projekt, False)
 
         ' The supplier list is filled only when at least one matching site file exists.
         If _liste IsNot Nothing Then
@@ -353,6 +353,30 @@ Partial Module ModPVscout
             Next
         End If
     End Sub
+
+#End Region
+
+#Region "Pfade der Datenbanken (aus den Aufrufern geschrieben)"
+
+    ' Written from its callers (OpenProject): where the databases a project may need lie: the
+    ' location folder, the location data folder and the module database file.
+    Private ReadOnly Property PfadStandortdatenbank As String
+        Get
+            Return getPfadStandorte()
+        End Get
+    End Property
+
+    Private ReadOnly Property PfadWetterdaten As String
+        Get
+            Return getStandortDatenpfad()
+        End Get
+    End Property
+
+    Private ReadOnly Property PfadModuldatenbank As String
+        Get
+            Return IO.Path.Combine(getPfadDatabase(), db.c_DateinameDatenbank_PVModule)
+        End Get
+    End Property
 
 #End Region
 

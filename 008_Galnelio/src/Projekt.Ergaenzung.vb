@@ -292,4 +292,64 @@ Partial Public Class Projekt
         End Get
     End Property
 
+
+    ' ---- Written from their callers (kern13) ----
+
+    ' ModPVscout.19.vb OpenProject: whether the project needs the location, weather or module
+    ' database to open; set by nothing yet, so an opened project needs none of them.
+    Public Property BenoetigtStandortdatenbank As Boolean
+    Public Property BenoetigtWetterdaten As Boolean
+    Public Property BenoetigtModuldatenbank As Boolean
+
+    ' ModPVscout.18.vb: whether the project holds a roof list with project infos, roof templates or
+    ' visualisations; the project holds none of these lists.
+    Public Function hatDaecherliste_ProjektInfos() As Boolean
+        Return False
+    End Function
+
+    Public Function hatDachzeichnungenListePrototypen() As Boolean
+        Return False
+    End Function
+
+    Public Function hatVisualisierungenListe() As Boolean
+        Return False
+    End Function
+
+    ' ModPVscout.18.vb: the project's roof list handed to the main window.
+    Public Function getDaecherliste_ProjektInfos() As Object
+        Return Daecherliste
+    End Function
+
+    ' ModPVscout.17.vb: the project data are marked as changed now.
+    Public Sub Projektdaten_Aktualisieren()
+        If Projektdaten IsNot Nothing Then Projektdaten.DatumAenderung = Now
+    End Sub
+
+    ' ModPVscout.15/.37: a holder of the roof drawing being edited (the generator's, the current environment's).
+    Public Class Dachzeichnungshalter
+        Public Property Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Public Sub setDachzeichnung(ByVal p_Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+            Dachzeichnung = p_Dachzeichnung
+        End Sub
+    End Class
+    Public Property Generator As New Dachzeichnungshalter
+    Public Property aktuelleUmgebung As New Dachzeichnungshalter
+
+    ' Projekt.8.vb Equals: the minimum roof pitch, compared by its value; Nothing until set.
+    Public Class Mindestwert
+        Public Property Wert As Decimal
+    End Class
+    Private m_MindestDachneigung As Mindestwert
+
+    ' Projekt.8.vb isPrintable: the selected layout with its counts of parallel and serial rows;
+    ' Nothing until a layout is chosen, so the project is not printable before.
+    Public Class Reihenanzahl
+        Public Property Anzahl As Integer
+    End Class
+    Public Class Auslegungsauswahl
+        Public Property IsReihenParallel As New Reihenanzahl
+        Public Property IsReihenSeriell As New Reihenanzahl
+    End Class
+    Public Property SelectedAuslegung As Auslegungsauswahl
+
 End Class

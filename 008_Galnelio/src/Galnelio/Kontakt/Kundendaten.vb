@@ -22,6 +22,9 @@ Namespace Galnelio.Kontakt
         Private m_Logo As Bitmap
         Private m_Beschreibung As String
         Private m_LandISO As String
+        ' Written from its callers (FrmKundendaten.3.vb schreibeWerte): the customer's IBAN and BIC, read as fields.
+        Friend m_Iban As String
+        Friend m_Bic As String
 
 #Region "XML Serialisation"
 

@@ -41,6 +41,15 @@ Namespace Galnelio.Standort
             End Get
         End Property
 
+        ' Written from its callers (ModPVscout.19.vb): the country prefix of the place, the first two
+        ' letters of its country ID (IDLand "DE000" gives "DE").
+        Public ReadOnly Property LandPrefix() As Galnelio.Typ.Laenderprefix
+            Get
+                If String.IsNullOrEmpty(IDLand) Then Return Nothing
+                Return New Galnelio.Typ.Laenderprefix(IDLand.Substring(0, Math.Min(2, IDLand.Length)))
+            End Get
+        End Property
+
         Public ReadOnly Property Region() As String
             Get
                 Return IDRegion

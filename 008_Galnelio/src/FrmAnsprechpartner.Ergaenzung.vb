@@ -1,0 +1,47 @@
+Imports Galnelio.Helper.XML
+Imports Galnelio.Kontakt
+
+Partial Public Class FrmAnsprechpartner
+
+    ' Written from their callers (FrmAnsprechpartner.2/.3): the mask's fields for company,
+    ' department, position and designation, and the search box.
+    Friend WithEvents tbFirma As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    Friend WithEvents tbAbteilung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    Friend WithEvents tbPosition As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    Friend WithEvents tbBezeichnung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    Friend WithEvents tbSuche As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+
+    ' Written from its callers (checkValues): the back colour of an empty required field; no
+    ' colour is given in the code, so it stays Color.Empty (the default back colour).
+    Private color_pflichtfeld As Color
+
+    ' Written from its callers: the planning mode the buttons switch off.
+    Private m_Vorausplanung As Boolean
+
+    Private Sub setVorausplanung(ByVal p_Vorausplanung As Boolean)
+        m_Vorausplanung = p_Vorausplanung
+    End Sub
+
+    ' Written from its callers (schreibeWerte): a contact in the mask can be saved.
+    Private Sub setDaten()
+        buSave.Enabled = True
+    End Sub
+
+    ' Written from its callers (buExport/buImport): the default exchange file of the contacts in
+    ' the user's data folder ...
+    Private Function GetXMLFile() As String
+        Return IO.Path.Combine(ModPfadangaben.getPfadAnwenderDaten(), "Ansprechpartner.xml")
+    End Function
+
+    ' ... which is created as an empty contact list when it does not exist.
+    Private Sub erstelleXMLFile(ByVal p_Datei As String)
+        Serialisation(Of List(Of Ansprechpartner)).startSerialize(p_Datei, New List(Of Ansprechpartner), enumSerialisationType.XML, False)
+    End Sub
+
+    ' Written from its callers (buNew2Close): the dialog closes without saving.
+    Private Sub closeWithoutSaving()
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+End Class
