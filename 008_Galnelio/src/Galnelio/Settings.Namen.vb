@@ -270,5 +270,15 @@ Namespace Galnelio
             End Get
         End Property
 
-    End Class
+            ' Written from its callers (UserProjektdaten.vb): the default lightning protection of new
+        ' project data (Nothing: none given) and whether the project's own values are shown over it
+        ' (on, since no setting screen switches it).
+        Public Class Blitzschutzeinstellung
+            Public Property Blitzschutz As Boolean
+            Public Property BlitzschutzTyp2 As Boolean
+        End Class
+        Public Property Blitzschutzvorgabe As Blitzschutzeinstellung
+        Public Property BlitzschutzAusProjekt As Boolean = True
+
+End Class
 End Namespace

@@ -24,35 +24,35 @@ Partial Public Class UserStandort
                 ' Each case pairs a standard's unknown value with category 4 of that same
                 ' standard; keep that pairing when adding a country.
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_FR_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_ES_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_IT_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_EUR_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CZ_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_TR_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_AT_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_CH_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_PL_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_NL_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_LI_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_BE_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_GR_4)
                 Case Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_UNBEKANNT
-                    GelaendekategorieSetzen(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_4)
+                    changeGelaendekategorie(sender, Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_SK_4)
             End Select
         End If
     End Sub

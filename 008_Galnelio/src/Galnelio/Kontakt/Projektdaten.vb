@@ -30,6 +30,46 @@ Public Class Projektdaten : Inherits Kontakt
 	Private m_UessTyp2 As Boolean
 #End Region
 
+#Region "Konstruktoren"
+	Public Sub New()
+	End Sub
+
+	' Written from its caller (UserProjektdaten.2.vb getProjektdaten): the project data from the
+	' screen's fields, in the caller's order. Values Projektdaten has no field for (fire office,
+	' project type, title, project date, risk) are not held; the print date is taken only where
+	' the caller marks it valid.
+	Public Sub New(ByVal p_VorName As String, ByVal p_Nachname As String, ByVal p_Ort As String, ByVal p_Plz As String, _
+				   ByVal p_Land As String, ByVal p_Email As String, ByVal p_Fax As String, ByVal p_Feuerwehr As String, _
+				   ByVal p_Handy As String, ByVal p_LandISO As String, ByVal p_Strasse As String, ByVal p_Telefon As String, _
+				   ByVal p_ProjektID As String, ByVal p_ProjectName As String, ByVal p_ProjectType As String, ByVal p_Projektname As String, _
+				   ByVal p_Projekttitel As String, ByVal p_Ansprechpartner As Ansprechpartner, ByVal p_Entfernung As Object, _
+				   ByVal p_Grundbezeichnung As String, ByVal p_Zuschlag As Object, ByVal p_Erstelldatum As String, _
+				   ByVal p_Druckdatum As Date, ByVal p_Projektdatum As Date, ByVal p_Benutzerdatum As Date, _
+				   ByVal p_ProjektdatumGueltig As Boolean, ByVal p_DruckdatumGueltig As Boolean, ByVal p_Risiko As Double)
+		Me.VorName = p_VorName
+		Me.Name = p_Nachname
+		Me.Ort = p_Ort
+		Me.Postleitzahl = p_Plz
+		Me.Land = p_Land
+		Me.Email = p_Email
+		Me.Fax = p_Fax
+		Me.Mobil = p_Handy
+		Me.Strasse = p_Strasse
+		Me.Telefon = p_Telefon
+		m_LandISO = p_LandISO
+		m_ProjektID = p_ProjektID
+		m_Projektnummer = p_ProjektID
+		m_Projektname = If(String.IsNullOrEmpty(p_Projektname), p_ProjectName, p_Projektname)
+		m_Ansprechpartner = p_Ansprechpartner
+		m_EntfernungZumElekrischenStandort = CInt(p_Entfernung)
+		m_GrundstueckBezeichnung = p_Grundbezeichnung
+		m_Zuschlag = CDbl(p_Zuschlag)
+		Date.TryParse(p_Erstelldatum, m_DatumErstellung)
+		If p_DruckdatumGueltig Then m_DatumDruck = p_Druckdatum
+		m_DatumBenutzerdefiniert = p_Benutzerdatum
+	End Sub
+#End Region
+
 #Region "XML Serialization"
 	Public Overrides Function GetSchema() As System.Xml.Schema.XmlSchema
 		Return Nothing
