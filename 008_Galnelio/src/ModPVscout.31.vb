@@ -100,9 +100,9 @@ Partial Public Module ModPVscout
         If awr IsNot Nothing Then
             For Each curfreischalter In awr
                 If curfreischalter.Aktiv Then
-                    If curfreischalter.Spannung_V >= p_UoMaxPVGenerator_V _
-                        And curfreischalter.Strom_A >= p_IscMaxPVGenerator_A _
-                        And curfreischalter.Anzahl_Eingaenge >= p_StrangAnzahl _
+                    If curfreischalter.UdcMax_V >= p_UoMaxPVGenerator_V _
+                        And curfreischalter.ImaxGesamt_A >= p_IscMaxPVGenerator_A _
+                        And curfreischalter.StranganzahlMax >= p_StrangAnzahl _
                         And curfreischalter.Typ = p_Ueberspannungsschutz _
                         And curfreischalter.WR_Reduziert = p_MitReduzierung Then
 

@@ -405,4 +405,14 @@ Partial Public Module ModPVscout
 
 #End Region
 
+
+    ' Written from its callers: the status message of the design check by its number (1: too few
+    ' modules for a design), as the check adds it.
+    Private Function getStatusMessage(ByVal p_Nummer As Integer) As Galnelio.Controls.StatusMonitor.Objekt
+        If p_Nummer = 1 Then
+            Return New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.AUSLEGUNG_PVANZAHL_ZU_GERING, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
+        End If
+        Return Nothing
+    End Function
+
 End Module

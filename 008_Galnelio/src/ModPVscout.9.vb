@@ -391,4 +391,22 @@ Partial Public Module ModPVscout
     End Function
 
 
+
+    ' Written from its callers (the database check above): the texts of the check are passed on
+    ' as given (AddText returns its text) ...
+    Public Class Sprachsammlung
+        Public Function AddText(ByVal p_Text As String) As String
+            Return p_Text
+        End Function
+    End Class
+    Private g_SprachTranslations As New Sprachsammlung
+
+    ' ... and each heading is written to the program's log with the article numbers listed under it.
+    Private Sub logIPV(ByVal p_Ueberschrift As String, ByVal p_Zeilen As String())
+        Galnelio.Log.Log.Add(p_Ueberschrift)
+        For Each l_Zeile As String In p_Zeilen
+            Galnelio.Log.Log.Add(l_Zeile)
+        Next
+    End Sub
+
 End Module
