@@ -745,7 +745,7 @@ Partial Public Class Projekt
                     Dim GestellM As PVscout.BaseGestellsystem.Obrotor = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.Obrotor)
 
                     'no PVModul
-                    If GestellM.PVModul Is Nothing Then
+                    If GestellM.Modul Is Nothing Then
                         ' Without a module, stored values below 2.31 become AUFSTAENDERUNG_MACH1,
                         ' and values from 2.31 up become AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST.
                         If GestellM.Gestellsystem < 2.31 Then
@@ -787,16 +787,16 @@ Partial Public Class Projekt
                     ' A sub-system without a module receives the result of the drawing module's
                     ' Clone(). SubGestellChanged records this so the module tables are rebuilt
                     ' below.
-                    If GestellS IsNot Nothing AndAlso GestellS.PVModul Is Nothing Then
+                    If GestellS IsNot Nothing AndAlso GestellS.Modul Is Nothing Then
                         SubGestellChanged = True
-                        GestellS.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
+                        GestellS.Modul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
                     End If
 
                     'nochmalsSubmodul in teilmodule übertragen-> keine PVModulliste=> Modul für alle!!!
                     Dim GestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = TryCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
-                    If GestellCalnovia IsNot Nothing AndAlso GestellCalnovia.PVModul Is Nothing Then
+                    If GestellCalnovia IsNot Nothing AndAlso GestellCalnovia.Modul Is Nothing Then
                         SubGestellChanged = True
-                        GestellCalnovia.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
+                        GestellCalnovia.Modul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
 
                     End If
 
@@ -824,9 +824,9 @@ Partial Public Class Projekt
                     End If
 
                     Dim GestellRallaTix As PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix = TryCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
-                    If GestellRallaTix IsNot Nothing AndAlso GestellRallaTix.PVModul Is Nothing Then
+                    If GestellRallaTix IsNot Nothing AndAlso GestellRallaTix.Modul Is Nothing Then
                         SubGestellChanged = True
-                        GestellRallaTix.PVModul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
+                        GestellRallaTix.Modul = CType(CType(DachZeichnung.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
                     End If
 
 
@@ -837,13 +837,13 @@ Partial Public Class Projekt
                         'geändert 26.3.2009
                         'wenn sub gestell, und vorher kein design erzeugt, dann hier erzeugen
                         Dim GestellRallaTix1 As PVscout.BaseGestellsystem.RallaTix = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.RallaTix)
-                        GestellRallaTix1.RallaTixDesign = CType(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
+                        GestellRallaTix1.GestellsystemDaten = CType(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix)
 
                         DachZeichnung.DatenDachzeichnung = GestellRallaTix1
                         DachZeichnung.Gestellsystem = GestellRallaTix1.GestellsystemDaten
                     End If
 
-                    ' Garleren is stored as Standalone on the Welvotia base data when that data has
+                    ' Garleren is stored as the Welvotia base data's system (GestellsystemDaten) when that data has
                     ' no GestellsystemDaten yet.
                     If Not DachZeichnung.DatenDachzeichnung Is Nothing AndAlso DachZeichnung.DatenDachzeichnung.GestellsystemDaten Is Nothing AndAlso _
                         TypeOf DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
@@ -852,7 +852,7 @@ Partial Public Class Projekt
 
                         'wenn vorher kein design erzeugt, dann hier erzeugen
                         ' Standalone daten
-                        GestellSCH.Standalone = CType(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren)
+                        GestellSCH.GestellsystemDaten = CType(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren)
                         DachZeichnung.DatenDachzeichnung = GestellSCH
                     End If
 
@@ -867,7 +867,7 @@ Partial Public Class Projekt
                                 DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem).SchieberKlemme = Gestell.KlemmenAllgmeinSchiene
                             End If
 
-                            Gestell.RallaTixDesign = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem)
+                            Gestell.GestellsystemDaten = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem)
                             DachZeichnung.DatenDachzeichnung = Gestell
                         ElseIf TypeOf DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem Then
                             Dim Gestell As PVscout.BaseGestellsystem.RallaTix = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.RallaTix)
@@ -882,7 +882,7 @@ Partial Public Class Projekt
                                 DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem).Modulflaechenschiene_Rechts = Gestell.KlemmenAllgmeinSchiene
                             End If
 
-                            Gestell.RallaTixDesign = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)
+                            Gestell.GestellsystemDaten = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)
                             DachZeichnung.DatenDachzeichnung = Gestell
 
                         ElseIf TypeOf DachZeichnung.Gestellsystem Is PVscout.Gestellsystem.RALLATIX.EinlegeSystem Then
@@ -899,7 +899,7 @@ Partial Public Class Projekt
                                 DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem).EndStueck = Gestell.TempArtikelnummern(ArtNr_MPT_Endstueck)
                             End If
 
-                            Gestell.RallaTixDesign = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem)
+                            Gestell.GestellsystemDaten = DirectCast(DachZeichnung.Gestellsystem, PVscout.Gestellsystem.RALLATIX.EinlegeSystem)
                             DachZeichnung.DatenDachzeichnung = Gestell
                         End If
                     End If
@@ -908,35 +908,35 @@ Partial Public Class Projekt
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.LANNELIA Then
                         Dim Gestell As PVscout.BaseGestellsystem.LANNELIA = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.LANNELIA)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.Lanvotra Then
                         Dim Gestell As PVscout.BaseGestellsystem.Lanvotra = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.Lanvotra)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.MiveTro Then
                         Dim Gestell As PVscout.BaseGestellsystem.MiveTro = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.MiveTro)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.IXRATEC Then
                         Dim Gestell As PVscout.BaseGestellsystem.IXRATEC = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.IXRATEC)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.welvinex Then
                         Dim Gestell As PVscout.BaseGestellsystem.welvinex = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.welvinex)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
@@ -944,21 +944,21 @@ Partial Public Class Projekt
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.SelraRio Then
                         Dim Gestell As PVscout.BaseGestellsystem.SelraRio = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.SelraRio)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.Zenlalio Then
                         Dim Gestell As PVscout.BaseGestellsystem.Zenlalio = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.Zenlalio)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 
                     If TypeOf DachZeichnung.DatenDachzeichnung Is PVscout.BaseGestellsystem.elmenia Then
                         Dim Gestell As PVscout.BaseGestellsystem.elmenia = TryCast(DachZeichnung.DatenDachzeichnung, PVscout.BaseGestellsystem.elmenia)
 
-                        Gestell.Standalone = DachZeichnung.Gestellsystem
+                        Gestell.GestellsystemDaten = DachZeichnung.Gestellsystem
                         DachZeichnung.DatenDachzeichnung = Gestell
                     End If
 

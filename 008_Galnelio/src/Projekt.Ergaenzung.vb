@@ -352,4 +352,8 @@ Partial Public Class Projekt
     End Class
     Public Property SelectedAuslegung As Auslegungsauswahl
 
+    ' Projekt.2.vb (older RallaTix files): the key of the end piece among the rack's temporary
+    ' article numbers; a key, so it holds its own name.
+    Public Const ArtNr_MPT_Endstueck As String = "ArtNr_MPT_Endstueck"
+
 End Class
