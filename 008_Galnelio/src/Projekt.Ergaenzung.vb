@@ -356,4 +356,61 @@ Partial Public Class Projekt
     ' article numbers; a key, so it holds its own name.
     Public Const ArtNr_MPT_Endstueck As String = "ArtNr_MPT_Endstueck"
 
+    ' Galnelio/Verschaltung.11.vb (ausl13): the project's roof variant, counted in systems (one per
+    ' roof drawing) ...
+    Public Class Dachvariantendaten
+        Public Property AnzahlSysteme As Integer
+    End Class
+    Public ReadOnly Property Dachvariante As Dachvariantendaten
+        Get
+            Return New Dachvariantendaten With {.AnzahlSysteme = Daecherliste.Count}
+        End Get
+    End Property
+
+    ' ... and the factor the power ratio is divided by: one per system.
+    Public Function berechneFaktoren() As Decimal
+        Return Dachvariante.AnzahlSysteme
+    End Function
+
+    ' ModPVscout.55.vb (modrest13): the configuration the yield files are read from: the database
+    ' folder and the registry sub key (none named in the code).
+    Public Class Konfiguration
+        Public ReadOnly Property DatenbankOrdner As String
+            Get
+                Return ModPfadangaben.getPfadDatabase()
+            End Get
+        End Property
+        Public Property registrySubOrder As String = String.Empty
+    End Class
+    Public ReadOnly Property MyConfig As New Konfiguration
+
+    ' PVscout/ModPVscout.11.vb (modrest13): the module type chosen for the project; Nothing until chosen.
+    Public Class Modulauswahl
+        Public Property ModulTyp As String
+    End Class
+    Public Property PVModulAuswahl As Modulauswahl
+
+    ' ModPVScout.46.vb (modrest13): no design was found; the project keeps no warning list of its
+    ' own, the caller shows the status message.
+    Public Shared Sub addWarnings()
+    End Sub
+
+    ' ModPVscout.45.vb (modrest13): the chosen load profile as its XML text; empty until set.
+    Public Property LastprofilDaten As String
+
+    ' ModPVscout.58.vb (modrest13): the key the design data are saved under (the project's ID) and
+    ' the result of a complete calculation (Nothing until one was made).
+    Public ReadOnly Property Key As String
+        Get
+            Return ProjektID
+        End Get
+    End Property
+    Public Property BerechnungKomplett As Object
+
+    ' PVscout/ModPVscout.9.vb (modrest13): the bill of materials of direct entry for a roof and
+    ' field is the project's bill of materials of that roof and field.
+    Public Function getDirektEingabeStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
+        Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
+    End Function
+
 End Class

@@ -54,4 +54,14 @@ Partial Public Class UserStandort
         DirectCast(p_Ctrl, IReloadable).ResetMe()
     End Sub
 
+    ' Written from their callers (ModPVscout.47.vb): the weather data of a place are the place's own
+    ' data (radiation and temperatures read from its file), and its label for the user is its place name.
+    Public Shared Function getWetterdaten(ByVal p_Standort As Galnelio.Standort.Standort) As System.Xml.Serialization.IXmlSerializable
+        Return p_Standort
+    End Function
+
+    Public Shared Function getZielstandortAsUserString(ByVal p_Standort As Galnelio.Standort.Standort) As String
+        Return p_Standort.Ort
+    End Function
+
 End Class

@@ -280,5 +280,20 @@ Namespace Galnelio
         Public Property Blitzschutzvorgabe As Blitzschutzeinstellung
         Public Property BlitzschutzAusProjekt As Boolean = True
 
+        ' Written from their callers (ModPVscout.44/.52/.57, modrest13): the expert design switches
+        ' (off until set), the default file name of the exported bill of materials (its own name) and
+        ' the default credit interest rate in percent (no value in the code: 0 until set).
+        Public Property isExperteAuslegung As Boolean
+        Public Property isExperteAuslegung_SolarEdgeMaxAnzahlPhasenUnterschiedlich As Boolean
+        Public ReadOnly Property DateinameStueckliste As String
+            Get
+                Return "DateinameStueckliste"
+            End Get
+        End Property
+        Public Property KreditZinssatz As Decimal
+        Public Function getKreditZinssatz() As Decimal
+            Return KreditZinssatz
+        End Function
+
 End Class
 End Namespace

@@ -10,6 +10,9 @@ Namespace Galnelio.Standort
         ' Written from its callers (UserStandort.2.vb saveGK): whether the terrain category was set by hand.
         Public Property GK_manuell As Boolean
 
+        ' Written from its callers (PVscout/modPVscout.4.vb): the terrain form of the place; Nothing until set.
+        Public Property Topologie As Galnelio.Standort.Typ.Topologie
+
         ''' <summary>Gewicht einer Protokollzeile.</summary>
         Private Enum LogLevel
             Focus = 0
