@@ -170,7 +170,7 @@ Partial Public Module ModPVscout
 
         ' This writes into g_projekt.KundenDaten directly, which is why the object must exist
         ' first.
-        Call setKundendatenVonOrderData(p_OrderData.Kundendaten)
+        Call setKundendatenVonOrderData(p_OrderData.Costumer)
 
         '' daten übertragen
         If g_projekt.ProjektDaten Is Nothing Then
@@ -183,7 +183,7 @@ Partial Public Module ModPVscout
         tmp_Commission = p_OrderData.Commission
         tmp_Referee = p_OrderData.Referee
 
-        Call setProjektdatenVonOrderData(p_OrderData.Projektdaten,
+        Call setProjektdatenVonOrderData(p_OrderData.DeliveryAddress,
                                          p_OrderData.DeliveryDate,
                                          tmp_Projektnummer,
                                          tmp_Commission,
@@ -276,7 +276,7 @@ Partial Public Module ModPVscout
             ' String.Empty here.
             If (artikelItem.getArtikelnummer() <> String.Empty) Then
 
-                outputFile.WriteLine(artikelItem.getArtikelnummer & ";" & artikelItem.m_Bezeichnung & ";" & artikelItem.m_EK_Preis)
+                outputFile.WriteLine(artikelItem.getArtikelnummer & ";" & artikelItem.getBeschreibung1() & ";" & artikelItem.getPreis())
 
             End If
         Next
@@ -284,5 +284,50 @@ Partial Public Module ModPVscout
         outputFile.Dispose()
 
     End Sub
+
+
+#Region "ERP (aus den Aufrufern geschrieben)"
+
+    ' Written from its callers (starteERPExport): the ERP system the program was started with ...
+    Private Function getERPSystem() As Galnelio.ERP.Partner
+        Return Galnelio.ERP.ERPConnetion.Partner
+    End Function
+
+    ' ... and whether it takes order data (QuavitecSharp).
+    Private Function hasERPQuavitecSharp(ByVal p_ERPSystem As Galnelio.ERP.Partner) As Boolean
+        Return p_ERPSystem IsNot Nothing AndAlso p_ERPSystem.isQuavitecSharp()
+    End Function
+
+    ' Written from its callers: the nominal power of a combination in kWp ...
+    Private Function getNennleistungKWp(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_gruppiert As Boolean) As Double
+        Return p_Kombination.Leistung_W(p_gruppiert) / 1000
+    End Function
+
+    ' ... and its specific yield in kWh per kWp (its yearly yield over its nominal power; 0 without power).
+    Private Function getSpezErtrag(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_gruppiert As Boolean) As Double
+        Dim l_Leistung_kWp As Double = getNennleistungKWp(p_Kombination, p_gruppiert)
+        If l_Leistung_kWp <= 0 Then Return 0
+        Return p_Kombination.getGesamtErtrag_kWh(p_gruppiert) / l_Leistung_kWp
+    End Function
+
+    ' Written from its callers: the two other ERP systems, told apart by what their export modules
+    ' hold: StepAhead writes the roofs' measured data (Aufmass), Vellemex the articles (product data).
+    Private Function hasERPAufmass(ByVal p_ERPSystem As Galnelio.ERP.Partner) As Boolean
+        Return p_ERPSystem IsNot Nothing AndAlso p_ERPSystem.isStepAhead()
+    End Function
+
+    Private Function hasERPProduktdatenbank(ByVal p_ERPSystem As Galnelio.ERP.Partner) As Boolean
+        Return p_ERPSystem IsNot Nothing AndAlso p_ERPSystem.isVellemex()
+    End Function
+
+    Private Sub doAufmassExport(ByVal p_Folder As Object, ByVal p_isFile As Boolean, ByVal p_ertrag As Double, ByVal p_nennleistung As Double)
+        Galnelio.ERP.StepAhead.ImExportProjektdaten.schreibeProjektdatenStepAhead(CStr(p_Folder), p_isFile, p_ertrag, p_nennleistung)
+    End Sub
+
+    Private Sub doProduktDatenExport(ByVal p_Folder As Object, ByVal p_isFile As Boolean, ByVal p_ertrag As Double, ByVal p_nennleistung As Double)
+        Galnelio.ERP.Vellemex.ImExportProjektdaten.schreibeProjektdatenVellemex(p_Folder, p_isFile, p_ertrag, p_nennleistung)
+    End Sub
+
+#End Region
 
 End Module

@@ -435,4 +435,16 @@ Public Module ModPfadangaben
     End Function
 #End Region
 
+#Region "Vorlagen und Visualisierungen (aus den Aufrufern geschrieben)"
+    ' Written from their callers (ModPVscout.18.vb OpenProject): the files of the roof templates and
+    ' of the visualisations in the user's data folder, each named after itself.
+    Public Function getPfadVorlagenDach() As String
+        Return System.IO.Path.Combine(getPfadAnwenderDaten(), "VorlagenDach")
+    End Function
+
+    Public Function getPfadVisualisierung() As String
+        Return System.IO.Path.Combine(getPfadAnwenderDaten(), "Visualisierung")
+    End Function
+#End Region
+
 End Module
