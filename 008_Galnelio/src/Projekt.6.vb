@@ -105,7 +105,7 @@ Partial Public Class Projekt
             End If
             ' Only combination 0 is counted, and its value is divided by 1000, e.g. 9800 becomes
             ' 9.8.
-            pvleistung_kW += Me.Kombination.getKombination(0).getPVLeistung_kW(False) / 1000.0
+            pvleistung_kW += Me.Kombination.getKombination(0).Leistung_W(False) / 1000.0
         End If
 
         ' A zero result, including when no combination object exists, falls back to the stored

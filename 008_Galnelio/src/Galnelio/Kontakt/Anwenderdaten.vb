@@ -33,6 +33,9 @@ Partial Public Class Anwenderdaten
     Private m_RabattSpeicher As Double
     Private m_RabattSonstiges As Double
 
+    ' Written from its callers (Projekt.4.vb): the user's customer group; empty until set.
+    Public Property Kundengruppe As String = String.Empty
+
     Public Property LandLaenderfreigabe() As Galnelio.Artikel.Laenderfreigabe.Land
         Get
             Return m_LandLaenderfreigabe

@@ -26,6 +26,14 @@ Namespace Galnelio.Kontakt
         Friend m_Iban As String
         Friend m_Bic As String
 
+        ' Written from its callers (Projekt.3.vb WriteXml): the customer's address block as the
+        ' project file stores it: name line, street, postcode and place, one per line.
+        Public ReadOnly Property ProjektkundeAdressBlock_Format_Serialize As String
+            Get
+                Return String.Join(vbCrLf, New String() {Trim(VorName & " " & Name), Strasse, Trim(Postleitzahl & " " & Ort)})
+            End Get
+        End Property
+
 #Region "XML Serialisation"
 
         ''' <summary>
