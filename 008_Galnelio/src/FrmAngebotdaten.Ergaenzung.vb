@@ -1,0 +1,19 @@
+Partial Public Class FrmAngebotdaten
+
+    ' Written from its callers (btnSave_Click): the record being edited in the mask is taken into
+    ' the list before the offer data are written.
+    Private Sub saveDataOut()
+        If m_EditingArtikel IsNot Nothing Then speicherDatensatz(m_lastSelectedIndex)
+    End Sub
+
+End Class
+
+' Written from its caller (FrmAngebotdaten.designer.vb): the designer switches the automatic help
+' of the two search parts on, as it does for the language controls; held.
+Partial Public Class UserpartProduktgruppenfilter
+    Public Property ActivateAutomaticHelp As Boolean
+End Class
+
+Partial Public Class UserpartArtikelsuche
+    Public Property ActivateAutomaticHelp As Boolean
+End Class
