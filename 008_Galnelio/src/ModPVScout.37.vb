@@ -226,7 +226,7 @@ Partial Public Module ModPVscout
         l_maxmodulverteiler = CType(l_modV.Clone(), Galnelio.Artikel.Modulverteiler)
       End If
 
-      If (l_modV.anzahlEingaenge > l_maxmodulverteiler.anzahlEingaenge) AndAlso (l_modV.Ueberwachung = p_mitueberwachung) Then
+      If (l_modV.anzahlEingaenge > l_maxmodulverteiler.anzahlEingaenge) AndAlso (l_modV.Stringueberwachung = p_mitueberwachung) Then
         If (p_maxanzahleingaenge) Then
           If (maxAnzahlEingaenge <= l_modV.anzahlEingaenge) Then
             l_maxmodulverteiler = CType(l_modV.Clone(), Galnelio.Artikel.Modulverteiler)
@@ -299,7 +299,7 @@ Partial Public Module ModPVscout
       End If
 
       If (p_minAnzEingaenge <= l_modV.anzahlEingaenge) Then 'Falls MaxAnzahlEingänge großer als vorgegebene Anzahl
-        If (l_modV.anzahlEingaenge > l_maxmodulverteiler.anzahlEingaenge) AndAlso (l_modV.Ueberwachung = p_mitueberwachung) Then
+        If (l_modV.anzahlEingaenge > l_maxmodulverteiler.anzahlEingaenge) AndAlso (l_modV.Stringueberwachung = p_mitueberwachung) Then
           If (p_maxanzahleingaenge) Then
             'max, suche größtes Element
             If (maxAnzahlEingaenge <= l_modV.anzahlEingaenge) Then

@@ -141,7 +141,7 @@ Partial Public Module ModPVscout
         For Each item In database
             ' With <=, a later entry with the same input count replaces an earlier one. Aktiv is
             ' not checked here, so an inactive pick is rejected at the end rather than skipped.
-            If item.getSolarstringueberwachung = p_Strangueberwachung AndAlso item.AnzahlEingaenge >= p_AnzBenutzerEingaenge AndAlso item.AnzahlEingaenge <= ArtikeltoReturn.AnzahlEingaenge Then 'finde kleinsten Verteiler
+            If item.Stringueberwachung = p_Strangueberwachung AndAlso item.AnzahlEingaenge >= p_AnzBenutzerEingaenge AndAlso item.AnzahlEingaenge <= ArtikeltoReturn.AnzahlEingaenge Then 'finde kleinsten Verteiler
                 ArtikeltoReturn = DirectCast(item.Clone(), Galnelio.Artikel.Modulverteiler)
             ElseIf p_AnzBenutzerEingaenge > ArtikeltoReturn.AnzahlEingaenge AndAlso item.Aktiv Then
                 ArtikeltoReturn = DirectCast(item.Clone(), Galnelio.Artikel.Modulverteiler)
