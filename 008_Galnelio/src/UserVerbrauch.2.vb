@@ -90,7 +90,7 @@ Partial Public Class UserVerbrauch
         _init = True
         ladeVerbrauch()
         ' Keeps the panel 30 pixels narrower than the control.
-        pnlLastgang.Width = Me.Width - 30
+        panDiagrammLastgang.Width = Me.Width - 30
         setFlagToSetUserControlAktiv(Me, True)
         _init = False
 

@@ -1,0 +1,56 @@
+Imports System.Data
+
+Partial Public Class UserVerbrauch
+
+    ' Written from its callers (setAktiv): the project's consumption values are written onto the screen ...
+    Private Sub ladeVerbrauch()
+        If ModPVscout.g_projekt Is Nothing Then Return
+        Me.tbGesamtverbauchJahr.setValue(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+        _lastValueConsumption = CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+        Me.cbAkkuBeachten.Checked = ModPVscout.g_projekt.Verbrauch_Akku_Beachten
+    End Sub
+
+    ' ... and taken back into the project (setDeaktiv).
+    Private Sub uebernehmeWerte()
+        If ModPVscout.g_projekt Is Nothing Then Return
+        pv_setVerbrauchGesamtJahresVerbrauch(Me)
+        ModPVscout.g_projekt.Verbrauch_Akku_Beachten = Me.cbAkkuBeachten.Checked
+    End Sub
+
+    ' Written from its callers (SaveMe): the yearly consumption entered becomes the project's.
+    Private Sub pv_setVerbrauchGesamtJahresVerbrauch(ByVal p_UserVerbrauch As UserVerbrauch)
+        ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = CDec(p_UserVerbrauch.tbGesamtverbauchJahr.getValueAsDouble(0))
+    End Sub
+
+    ' Written from its callers: whether the screen is the active one of the navigation.
+    Private m_UserControlAktiv As Boolean
+
+    Private Sub setFlagToSetUserControlAktiv(ByVal p_Ctrl As Object, ByVal p_Aktiv As Boolean)
+        m_UserControlAktiv = p_Aktiv
+    End Sub
+
+    ' Written from its callers (init): the storage option is open only with a storage licence.
+    Private Sub setLicense()
+        Me.cbAkkuBeachten.Enabled = ModPVscout.istSpeicherLizenziert()
+    End Sub
+
+    ' Written from its callers (fillchartLastgang): the chart's data, one row per point with its
+    ' time (date and time of day) and value, for the year ...
+    Private Function getDataSourceJahr(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
+        Dim l_Tabelle As New DataTable
+        l_Tabelle.Columns.Add("Zeitpunkt", GetType(DateTime))
+        l_Tabelle.Columns.Add("Wert", GetType(Double))
+        For i As Integer = 0 To p_ValueList.Length - 1
+            l_Tabelle.Rows.Add(p_DateList(i).Date.Add(p_TimeList(i).TimeOfDay), p_ValueList(i))
+        Next
+        Return l_Tabelle
+    End Function
+
+    ' ... and for one day, in the order of the time of day.
+    Private Function getDataSourceTag(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
+        Dim l_Tabelle As DataTable = getDataSourceJahr(p_DateList, p_TimeList, p_ValueList)
+        l_Tabelle.DefaultView.Sort = "Zeitpunkt"
+        Return l_Tabelle.DefaultView.ToTable()
+    End Function
+
+End Class
