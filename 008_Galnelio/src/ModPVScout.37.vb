@@ -320,4 +320,33 @@ Partial Public Module ModPVscout
 
 #End Region
 
+
+#Region "Modulauswahl (aus den Aufrufern geschrieben)"
+
+  ' Written from its callers: the module values the module choice works on (the module chosen
+  ' last); the module choice starts with none.
+  Public Class Modulwahl
+    Public Property Modulwerte As Galnelio.Artikel.PVModul
+    Public Sub setPVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+      Modulwerte = p_PVModul
+    End Sub
+  End Class
+  Private g_MW As New Modulwahl
+
+  ' Written from its callers: the module overview of an older main window; this program has none,
+  ' so it is only read while no module choice exists (never).
+  Private g_frmSolarmoduleUebersicht As Object
+
+  ' Written from its callers: the standard module is the settings' default module ...
+  Private Function getStandardPVModul() As Galnelio.Artikel.PVModul
+    Return g_SettingsApplication.getDefaultModul()
+  End Function
+
+  ' ... and a module is selected on the module choice by handing it to the choice's callback.
+  Private Sub selektierePVModul(ByVal p_func As Object, ByVal p_PVModul As Galnelio.Artikel.PVModul)
+    CType(p_func, UserAuswahlModul.selektierePVModul).Invoke(p_PVModul)
+  End Sub
+
+#End Region
+
 End Module
