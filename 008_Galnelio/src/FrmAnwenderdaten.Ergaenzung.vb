@@ -8,6 +8,7 @@ Partial Public Class FrmAnwenderdaten
         InitializeComponent()
         m_Anwenderdaten = If(p_Anwenderdaten, New Galnelio.Kontakt.Anwenderdaten)
         m_bmp = m_Anwenderdaten.Logo
+        Me.Telefon.Text = m_Anwenderdaten.Telefon
     End Sub
 
     Public ReadOnly Property Anwendername As String

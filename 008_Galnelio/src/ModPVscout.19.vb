@@ -374,7 +374,7 @@ Partial Module ModPVscout
 
     Private ReadOnly Property PfadModuldatenbank As String
         Get
-            Return IO.Path.Combine(getPfadDatabase(), db.c_DateinameDatenbank_PVModule)
+            Return System.IO.Path.Combine(getPfadDatabase(), db.c_DateinameDatenbank_PVModule)
         End Get
     End Property
 

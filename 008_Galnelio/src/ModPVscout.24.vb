@@ -119,7 +119,7 @@ Partial Public Module ModPVscout
                                                                               dlgNutzerdaten.Ort,
                                                                               dlgNutzerdaten.Kreis,
                                                                               dlgNutzerdaten.Email,
-                                                                              dlgNutzerdaten.Telefon,
+                                                                              dlgNutzerdaten.Telefon.Text,
                                                                               dlgNutzerdaten.Fax,
                                                                               dlgNutzerdaten.Internetadresse,
                                                                               dlgNutzerdaten.Ustd_Idnummer,
