@@ -44,7 +44,7 @@ Partial Public Class Projekt
 
             'Wenn eine Kombination da ist, dann die Stückliste dieser Konfiguration hinzufügen.
             If Kombination IsNot Nothing AndAlso Kombination.getKombinationen() IsNot Nothing AndAlso Kombination.getKombinationen().Count > 0 Then
-                m_stueckListenListe.addStueckliste(calcKompisAuslegung(Kombination, p_DachID, p_FeldID, 0, isResungKrueppel(p_DachID)))
+                m_stueckListenListe.addStueckliste(calcBillOfMaterials_KombinationListe(Kombination, p_DachID, p_FeldID, 0, isResungKrueppel(p_DachID)))
             End If
 
             'ac plan bom adden
