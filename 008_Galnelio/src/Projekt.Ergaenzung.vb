@@ -123,6 +123,8 @@ Partial Public Class Projekt
         End Sub
 
         Public Property KonsistenzlastgangErzwingen As Boolean
+        ' Written from its callers (GUI/Auslegung/UserAuslegung.3.vb, ausl13): whether the yield is computed EEG-conform; off until set.
+        Public Property isEEGKonform As Boolean
         Public Property SpeicherKapazitaetenErweitert As Galnelio.Typ.EntscheidungErweitert
 
         Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
@@ -412,5 +414,20 @@ Partial Public Class Projekt
     Public Function getDirektEingabeStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
         Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
     End Function
+
+    ' GUI/Auslegung/UserAuslegungAlternative.4.vb (ausl13): the design alternatives the project
+    ' holds; set to Nothing once one is adopted.
+    Private m_AuslegungsAlternativen As Object
+    Public Sub setAuslegungsAlternativen(ByVal p_Alternativen As Object)
+        m_AuslegungsAlternativen = p_Alternativen
+    End Sub
+
+    ' GUI/ACAnschlussplan/UserACAnschlussplan.2.vb (ausl13): the planning variant, its name and the
+    ' AC plan it plans; Nothing until a variant is made.
+    Public Class Planungsvariantendaten
+        Public Property Name As String = String.Empty
+        Public Property ACAnschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+    End Class
+    Public Property Planungsvariante As Planungsvariantendaten
 
 End Class

@@ -295,5 +295,20 @@ Namespace Galnelio
             Return KreditZinssatz
         End Function
 
+        ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.vb, ausl13): whether the
+        ' certificate column is shown; off until set.
+        Public Property CertificatePO As Boolean
+
+        ' Written from its callers (GUI/Auslegung/UserFilterWechselrichter.10.vb, ausl13): the general
+        ' settings; the program runs as the full version only as the licence says.
+        Public Class Allgemein
+            Public ReadOnly Property RunningOnFullVersion As Boolean
+                Get
+                    Return Global.ModMelvaToLizenz.isVollVersion()
+                End Get
+            End Property
+        End Class
+        Public ReadOnly Property EinstellungenAllgemein As New Allgemein
+
 End Class
 End Namespace

@@ -26,6 +26,12 @@ Namespace Galnelio.Kontakt
         Friend m_Iban As String
         Friend m_Bic As String
 
+        ' Written from its callers (GUI/Auslegung/UserAuslegung.2.vb, ausl13): the customer's type; empty until set.
+        Public Property Typ As String = String.Empty
+        Public Function getTyp() As String
+            Return Typ
+        End Function
+
         ' Written from its callers (Projekt.3.vb WriteXml): the customer's address block as the
         ' project file stores it: name line, street, postcode and place, one per line.
         Public ReadOnly Property ProjektkundeAdressBlock_Format_Serialize As String
