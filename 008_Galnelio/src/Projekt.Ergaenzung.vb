@@ -430,4 +430,16 @@ Partial Public Class Projekt
     End Class
     Public Property Planungsvariante As Planungsvariantendaten
 
+    ' ModPVscout.63.vb (modrest13): the references of the roof areas handed to the wizard list,
+    ' each with the roof drawing's tag and window handle.
+    Public Class DachFlächenReferenceItem
+        Public Property Tag As Object
+        Public Property Handle As Object
+        Public Sub New(ByVal p_Tag As Object, ByVal p_Handle As Object)
+            Tag = p_Tag
+            Handle = p_Handle
+        End Sub
+    End Class
+    Public ReadOnly Property Bazreferences As New List(Of DachFlächenReferenceItem)
+
 End Class
