@@ -2,9 +2,27 @@ Imports Galnelio.Controls
 
 Partial Public Class UserStandort
 
-    ' Written from its callers (UserStandort.2/.6/.7, Galnelio/UserStandort.2): the location the
-    ' screen shows, taken from the project whenever its values are written onto the screen.
-    Public Property Standort As Object
+    ' Written from its callers (UserStandort.2/.6/.7, Galnelio/UserStandort.2): the location values
+    ' the screen shows, taken from the project whenever its values are written onto the screen: the
+    ' manual load entry, the terrain category and the category list of its country.
+    Public Class Landangaben
+        Public Property Gelaendekategorie As Galnelio.Standort.Typ.Gelaendekategorie()
+    End Class
+    Public Class Standortangaben
+        Public Property manuelleLasteingabe As Boolean
+        Public Property Gelaendekategorie As Galnelio.Standort.Typ.Gelaendekategorie
+        Public ReadOnly Property Gelaendekategorien As Galnelio.Standort.Typ.Gelaendekategorie()
+            Get
+                Return Galnelio.Standort.Typ.Gelaendekategorie.getGelaendekategorienVon(Gelaendekategorie)
+            End Get
+        End Property
+        Public ReadOnly Property Land As Landangaben
+            Get
+                Return New Landangaben With {.Gelaendekategorie = Gelaendekategorien}
+            End Get
+        End Property
+    End Class
+    Public Property Standort As New Standortangaben
 
     ' Written from its callers (SaveMe): True while raiseBenutzerHNN runs.
     Private suppressRaiseNextChanged As Boolean
@@ -16,7 +34,7 @@ Partial Public Class UserStandort
     ' callback handed out with StandortdatenHolen, LieferantChanged and OrtChanged).
     Public Sub schreibeWerteAufGUI(ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
         If p_Projekt Is Nothing Then Return
-        Me.Standort = p_Projekt.Standort
+        Me.Standort = New Standortangaben With {.manuelleLasteingabe = p_Projekt.LasteingabeManuell, .Gelaendekategorie = p_Projekt.GK}
         schreibeZonenWerte(p_Projekt, p_refreshComboBox)
     End Sub
 

@@ -28,16 +28,21 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
-        ' Written from its callers (Galnelio/UserStandort.2.vb): the entry p_Index of the country list
-        ' that holds the category (index 0 is the country's unknown entry).
-        Public Shared Function Unbekannt(ByVal p_gk As Gelaendekategorie, ByVal p_Index As Integer) As Gelaendekategorie
+        ' Written from its callers (the location screen): the country list that holds the
+        ' category (index 0 is the country's unknown entry); the German list for a category of none.
+        Public Shared Function getGelaendekategorienVon(ByVal p_gk As Gelaendekategorie) As Gelaendekategorie()
             For Each l_Liste As Gelaendekategorie() In {getGelaendekategorienDE(), getGelaendekategorienIT(), getGelaendekategorienFR(), getGelaendekategorienES(), _
                                                         getGelaendekategorienGB(), getGelaendekategorienCZ(), getGelaendekategorienEUR(), getGelaendekategorienTR(), _
                                                         getGelaendekategorienAT(), getGelaendekategorienCH(), getGelaendekategorienPL(), getGelaendekategorienBE(), _
                                                         getGelaendekategorienNL(), getGelaendekategorienLI(), getGelaendekategorienSK(), getGelaendekategorienGR()}
-                If Array.IndexOf(l_Liste, p_gk) >= 0 Then Return l_Liste(p_Index)
+                If Array.IndexOf(l_Liste, p_gk) >= 0 Then Return l_Liste
             Next
-            Return Nothing
+            Return getGelaendekategorien()
+        End Function
+
+        ' Written from its callers (Galnelio/UserStandort.2.vb): the entry p_Index of that list.
+        Public Shared Function Unbekannt(ByVal p_gk As Gelaendekategorie, ByVal p_Index As Integer) As Gelaendekategorie
+            Return getGelaendekategorienVon(p_gk)(p_Index)
         End Function
 
     End Class
