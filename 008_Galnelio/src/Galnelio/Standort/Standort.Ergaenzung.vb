@@ -13,6 +13,10 @@ Namespace Galnelio.Standort
         ' Written from its callers (PVscout/modPVscout.4.vb): the terrain form of the place; Nothing until set.
         Public Property Topologie As Galnelio.Standort.Typ.Topologie
 
+        ' Written from its callers (UserGeneratorDaten.5.vb): the postcode of the place; the location
+        ' files give none, so it is empty until set.
+        Public Property Postleitzahl As String = String.Empty
+
         ''' <summary>Gewicht einer Protokollzeile.</summary>
         Private Enum LogLevel
             Focus = 0
