@@ -56,6 +56,11 @@ Namespace Galnelio.Sprache
             Return getText(p_TextNr.ToString())
         End Function
 
+        ''' <summary>Der Text eines Schlüssels, über die Instanz gefragt (GUI/Auslegung/UserAuslegung.3.vb: getInstance.getString): wie getText.</summary>
+        Public Function getString(ByVal p_TextKey As String) As String
+            Return getText(p_TextKey)
+        End Function
+
         ''' <summary>Der Name der deutschen Kultur (die erste Sprache des Programms).</summary>
         Public Const GER As String = "de-DE"
 
