@@ -442,4 +442,43 @@ Partial Public Class Projekt
     End Class
     Public ReadOnly Property Bazreferences As New List(Of DachFlächenReferenceItem)
 
+    ' UserGestellsystemObrotor.2.vb (herst13): the project's postcode with its load region; the
+    ' project holds no postcode data, so the region is 0 until set.
+    Public Class Postleitzahldaten
+        Public Property Region As Integer
+    End Class
+    Public Property Postleitzahl As New Postleitzahldaten
+
+    ' PVscout/BaseGestellsystem/Obrotor.5.vb (herst13): the project's country as culture names, its
+    ' language and region: those of the program's language.
+    Public Class Landdaten
+        Public Property Sprache As String
+        Public Property Region As String
+    End Class
+    Public ReadOnly Property Land As Landdaten
+        Get
+            Dim l_Name As String = Galnelio.Sprache.Sprache.CurrentCultureInfo.Name
+            Return New Landdaten With {.Sprache = l_Name, .Region = l_Name}
+        End Get
+    End Property
+
+    ' GUI/PVSpeicher/UserPVSpeicherAlternativen.3.vb (pvgen13): the project's storage data, whose
+    ' list of storage combinations is the project's (kombinationListeMitAkku).
+    Public Class Kombinationsliste
+        Public Property DataList As List(Of Galnelio.Auslegung.Kombination.Data)
+    End Class
+    Public Class PVDaten
+        Public Property ListKombinationenMitAkku As New Kombinationsliste
+    End Class
+    Public Function getPVData() As PVDaten
+        If m_kombinationListeMitAkku Is Nothing Then m_kombinationListeMitAkku = New Galnelio.Auslegung.Kombination.DataList
+        Dim l_Daten As New PVDaten
+        l_Daten.ListKombinationenMitAkku.DataList = m_kombinationListeMitAkku.getKombinationen()
+        Return l_Daten
+    End Function
+
+    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.4.vb (pvgen13): the currency factor of the prices;
+    ' 1 (the prices' own currency) until set.
+    Public Property waehrung As Decimal = 1D
+
 End Class
