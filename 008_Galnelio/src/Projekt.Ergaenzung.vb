@@ -481,4 +481,33 @@ Partial Public Class Projekt
     ' 1 (the prices' own currency) until set.
     Public Property waehrung As Decimal = 1D
 
+    ' GUI/PVGenerator/UserDachZeichnung.13.vb (pvgen13): whether the rail of a roof's Obrotor system
+    ' has its proof; the project records no such proof, so the screen keeps its note.
+    Public Function SchieneNachgewiesen(ByVal p_Dachzeichnung As Object) As Boolean
+        Return False
+    End Function
+
+    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.3.vb (pvgen13): the project's shading with its mode (the
+    ' shading type read from the project file).
+    Public Class Verschattungsdaten
+        Public Property Modus As String = String.Empty
+    End Class
+    Public ReadOnly Property Verschattung As Verschattungsdaten
+        Get
+            Return New Verschattungsdaten With {.Modus = If(VerschattungTyp, String.Empty)}
+        End Get
+    End Property
+
+    ' GUI/PVSpeicher (pvgen13): the storage chosen for the project (Nothing until chosen) and the
+    ' storage list the filter compares with: one entry, that storage.
+    Public Property PVSpeicher As Galnelio.Artikel.PvSpeicher
+    Public Class Speicherauswahl
+        Public Property PVSpeicher As Galnelio.Artikel.PvSpeicher
+    End Class
+    Public ReadOnly Property Speicherliste As List(Of Speicherauswahl)
+        Get
+            Return New List(Of Speicherauswahl) From {New Speicherauswahl With {.PVSpeicher = PVSpeicher}}
+        End Get
+    End Property
+
 End Class
