@@ -310,5 +310,9 @@ Namespace Galnelio
         End Class
         Public ReadOnly Property EinstellungenAllgemein As New Allgemein
 
+        ' Written from its callers (GUI/PVGenerator/UserFilterPVModule.5.vb, pvgen13): whether a chosen
+        ' module filter is applied at once; off until set.
+        Public Property FilterAutomatischAnwenden As Boolean
+
 End Class
 End Namespace
