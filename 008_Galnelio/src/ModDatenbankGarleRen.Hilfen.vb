@@ -45,4 +45,50 @@ Partial Module ModDatenbankGarleRen
         Public Property Modulbild As System.Drawing.Image
     End Class
 
+    ' Written from its callers (the database paths of ModDatenbankGarleRen.5): the program runs as the
+    ' planning program itself (PVscout mode), not in a test workspace nor as the Garleren edition.
+    Private ReadOnly Property IsTestModus As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Private ReadOnly Property IsGarlerenModus As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Private ReadOnly Property IsPVscoutModus As Boolean
+        Get
+            Return True
+        End Get
+    End Property
+
+    ' Written from its callers: the base folders the database files lie under, each ending with the
+    ' directory separator: the program's install folder, and the user's local folder as workspace.
+    Private Function getPfadGalnelio() As String
+        Return ModPfadangaben.getPfadInstallDir() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    Private Function getPfadGarleren() As String
+        Return ModPfadangaben.getPfadInstallDir() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    Private Function getPfadWorkspace() As String
+        Return ModPfadangaben.getPfadLokalerBenutzerordner() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    ' Written from its callers (reloadDatenbanken): the lists are read between opening and closing the
+    ' database; the lists are read from their files, so this only marks the connection as open.
+    Private m_DatenbankVerbindungOffen As Boolean
+
+    Private Sub oeffneDatenbankVerbindung()
+        m_DatenbankVerbindungOffen = True
+    End Sub
+
+    Private Sub schliesseDatenbankVerbindung()
+        m_DatenbankVerbindungOffen = False
+    End Sub
+
 End Module

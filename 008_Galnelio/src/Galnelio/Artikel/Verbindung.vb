@@ -7,6 +7,7 @@ Namespace Galnelio.Artikel
     ''' </summary>
     Public Class Verbindung
         Inherits Artikel
+        Implements Galnelio.Interface.Elektrik.IVerbindung
 
 
         ''' <summary>Anschlusssystem (MC4, Tyco ...) des Steckverbinders.</summary>

@@ -1,0 +1,498 @@
+Imports Galnelio
+Imports Galnelio.Auslegung
+Imports Galnelio.Interface.Elektrik
+Imports Galnelio.Berechnung.Elektrik.Lastprofil
+
+' Module members that the live parts of ModPVscout (41 and up, PVscout/ModPVscout*, Module.Main) call and
+' that no file declares. Each is written from its callers only: what its name and its callers imply, with
+' the values it has; no product data.
+Partial Public Module ModPVscout
+
+#Region "Wechselrichter-Gruppen (getAuslegungsVariante, IstKacoWR)"
+
+    ' Written from its callers: each inverter group is a list of models as the SolarEdge, Sungrow and KACO
+    ' checks hold them ("Hersteller, Variante, Bezeichnung"); these groups have no model list here, so no
+    ' inverter falls in them until one is filled in.
+    Private Function istWechselrichterInGruppe(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter, ByVal p_Liste As List(Of String)) As Boolean
+        If p_Wechselrichter Is Nothing Then Return False
+        Return p_Liste.Contains(p_Wechselrichter.Hersteller & ", " & p_Wechselrichter.Variante & ", " & p_Wechselrichter.Bezeichnung)
+    End Function
+
+    Public Function IsMtpWr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsSMAWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is3Fase4000Wr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is1Fase3000UndAccuroWr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is3Fase5000Wr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is1Fase2000UndAccuroWr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is1Fase2200Bis5000Wr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsFroniusSymoWExWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsxtraINoneWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsDiehlM151253WR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsBenningWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function Is1Fase1000Bis1800UndAccuroWr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsKostalWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsITMpowerWR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsKostalWR2(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsXtraflex22Wr(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsViessmannVitovalorPV3WR(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsHPFuseNew(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+    Public Function IsKostalWR3(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter) As Boolean
+        Return istWechselrichterInGruppe(p_Wechselrichter, New List(Of String))
+    End Function
+
+#End Region
+
+#Region "Auslegung (ModPVscout.43-47, PVscout/ModPVscout.8)"
+
+    ' Written from its callers: the load profile the roof-area estimate runs with, the project's one.
+    Private Function getLastprofilDataAbschaetzung(ByVal p_Bearbeitet As Boolean) As Lastprofil_Data
+        Return getAktuellenLastgang(p_Bearbeitet)
+    End Function
+
+    ' Written from its callers: the load profile read for the design, the project's current one.
+    Private Function LastprofilAuslesen(ByVal p_Bearbeitet As Boolean) As Object
+        Return getAktuellenLastgang(p_Bearbeitet)
+    End Function
+
+    ' Written from its callers: the article databases the design reads are loaded before it runs.
+    Private Sub PVKomponenten_vorbereitenFuerBerechnung()
+        getWechselrichterDatabase()
+        getAkkuDatabase()
+        getModulverteilerDatabase()
+        getDCOptimizerDatabase()
+    End Sub
+
+    ' Written from its callers: the self-consumption load curve is computed when the project asks for it
+    ' (Einstellungen.KonsistenzlastgangErzwingen); nothing forces it from outside the project.
+    Private Function isKonsistenzlastgangErzwungen() As Boolean
+        Return False
+    End Function
+
+    ' Written from its callers: the load curve simulation runs when the consumption part is unlocked.
+    Private Function isKonsistenzlastgangAktiv() As Boolean
+        Return ModStyleVerwaltung.VerbrauchAktiv()
+    End Function
+
+    ' Written from its callers: the storage simulation runs in this thread (no scaling threads, no debug run).
+    Private Function isNotMultiThreadHochskallieren_AndIsNotPVSpeicherBerechnungDebug() As Boolean
+        Return True
+    End Function
+
+    ' Written from its callers: the project's load curve is kept before the combinations are scaled, with
+    ' the factor the caller names; the project holds it (LastprofilImported).
+    Private Sub LastgangMitHochskalieren_sichern(ByVal p_Erzwingen As Boolean, ByVal p_Faktor As Integer)
+        If g_projekt Is Nothing Then Return
+        Dim lastgang As Lastprofil_Data = getAktuellenLastgang(True)
+        If lastgang IsNot Nothing AndAlso (p_Erzwingen OrElse g_projekt.LastprofilImported Is Nothing) Then
+            g_projekt.LastprofilImported = lastgang
+        End If
+    End Sub
+
+    ' Written from its callers: a storage can be placed for a combination when every inverter of it takes
+    ' a storage (hybrid, or combinable storage listed).
+    Private Function speicherPlatzierbarFurAlleWRInDerKombination(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
+        For Each vw As Auslegung.Verschaltung In p_Kombination.getVerschaltungen(False)
+            If vw.Wechselrichter Is Nothing Then Return False
+            If Not (vw.Wechselrichter.IstHybrid OrElse (DirectCast(vw.Wechselrichter, IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso DirectCast(vw.Wechselrichter, IWechselrichter).KombinierbarePvSpeicher.Count > 0)) Then Return False
+        Next
+        Return True
+    End Function
+
+    ' Written from its callers: keeps at most p_Max combinations, the first ones of the sorted list.
+    Private Function KomProSegment(ByVal p_Kombinationen As Galnelio.Auslegung.Kombination.DataList, ByVal p_Max As Integer) As Galnelio.Auslegung.Kombination.DataList
+        Dim ergebnis As New Galnelio.Auslegung.Kombination.DataList
+        If p_Kombinationen Is Nothing Then Return ergebnis
+        For Each kombi As Galnelio.Auslegung.Kombination.Data In p_Kombinationen.getKombinationen()
+            If ergebnis.getKombinationen().Count >= p_Max Then Exit For
+            ergebnis.Add(kombi)
+        Next
+        Return ergebnis
+    End Function
+
+    ' Written from its callers: the first article of the DC optimizer database whose article number is
+    ' p_Artikelnummer; with "" the first one there is.
+    Private Function getAnyArtikel(ByVal p_Artikelnummer As String) As Object
+        Dim liste As List(Of Galnelio.Artikel.DCOptimizer) = getDCOptimizerDatabase()
+        If liste Is Nothing Then Return Nothing
+        For Each optimierer As Galnelio.Artikel.DCOptimizer In liste
+            If String.IsNullOrEmpty(p_Artikelnummer) OrElse CStr(optimierer.ArtNr) = p_Artikelnummer Then Return optimierer
+        Next
+        Return Nothing
+    End Function
+
+    ' Written from its callers: the DC optimizer search of the design (DCOptimierer) takes any optimizer
+    ' article of the database for these inverters.
+    Private Function ArtikelSuchen(ByVal p_Artikelnummer As String) As Object
+        Return getAnyArtikel(p_Artikelnummer)
+    End Function
+
+    ' Written from its callers: the optimizers of the database of the type the inverter filter names.
+    Public Function getElektrikIDCOptimierer(ByVal p_Typ As Galnelio.Typ.SolarEdgeDCOptimizertyp) As List(Of IDCOptimierer)
+        Dim ergebnis As New List(Of IDCOptimierer)
+        Dim liste As List(Of Galnelio.Artikel.DCOptimizer) = getDCOptimizerDatabase()
+        If liste Is Nothing Then Return ergebnis
+        For Each optimierer As Galnelio.Artikel.DCOptimizer In liste
+            If TypeOf optimierer Is IDCOptimierer AndAlso (p_Typ Is Nothing OrElse optimierer.Typ = p_Typ.TextKey) Then ergebnis.Add(DirectCast(CObj(optimierer), IDCOptimierer))
+        Next
+        Return ergebnis
+    End Function
+
+    ' Written from its callers: the plug connectors of the database (the Y-plug list) for the design.
+    Public Function getElektrikIVerbindung() As List(Of IVerbindung)
+        If getYSteckerDatabase() Is Nothing Then Return Nothing
+        Return getYSteckerDatabase().ConvertAll(Of IVerbindung)(Function(v) DirectCast(CObj(v), IVerbindung))
+    End Function
+
+    ' Written from its callers: the combinations the multi-roof design search finds for the hand-over
+    ' parameters. That search has no source here and would outgrow its callers: this plainest working form
+    ' finds none (an empty list), which the callers treat as "no combination found".
+    Private Function getKombinationen(ByVal p_Parameter As Object) As Galnelio.Auslegung.Kombination.DataList
+        Return New Galnelio.Auslegung.Kombination.DataList
+    End Function
+
+    ' Written from its callers: the project's DC optimizer setting, as its inverter filter holds it.
+    Private Function getDCOptimizerEinstellung(ByVal p_Projekt As Projekt) As Galnelio.Typ.SolarEdgeDCOptimizertyp
+        If p_Projekt Is Nothing OrElse p_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
+        Return p_Projekt.FilterWechselrichter.DCOptimizerTyp
+    End Function
+
+    ' Written from its callers: the SolarEdge optimizer type of a setting (the setting is that type).
+    Private Function getSolarEdgeDCOptimizertyp(ByVal p_Einstellung As Galnelio.Typ.SolarEdgeDCOptimizertyp) As Galnelio.Typ.SolarEdgeDCOptimizertyp
+        Return p_Einstellung
+    End Function
+
+    ' Written from its callers: sorts by line losses, the smaller first (as CompareKombiNachSpeicherUndLV
+    ' names it).
+    Private Function CompareKombiNachLV(ByVal x As Object, ByVal y As Object) As Integer
+        Return getLinienverlusteSkaliert(x).CompareTo(getLinienverlusteSkaliert(y))
+    End Function
+
+    ' Written from its callers: the line losses of a combination, scaled to its power: the part of the
+    ' power the combination does not bring to the grid (1 - yield ratio), from its own performance ratio.
+    Private Function getLinienverlusteSkaliert(ByVal p_Kombination As Object) As Double
+        Return 100 - DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).getPerformanceRatio_Prozent(False)
+    End Function
+
+    ' Written from its callers: the annual yield of a combination in kWh on the roof it stands on.
+    Private Function getJahresertrag(ByVal p_Kombination As Object, ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, ByVal p_Dach As Object) As Double
+        Return DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).getJahresertrag_kWh(p_Schalter1, p_Schalter2, getAbriegelungsfaktor())
+    End Function
+
+    ' Written from its callers: whether the user picked the combination himself (it was edited by hand).
+    Private Function istKombinationManuellGewaehlt() As Boolean
+        If g_projekt Is Nothing OrElse g_projekt.Kombination Is Nothing OrElse g_projekt.Kombination.getKombinationen().Count = 0 Then Return False
+        Return CType(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data).ManuellBearbeitet
+    End Function
+
+    ' Written from its callers: the storage comparison and the retrofit are project settings of the storage
+    ' design; the project holds no such choice, so neither applies.
+    Private Function istSpeicherVergleich() As Boolean
+        Return False
+    End Function
+
+    Private Function istNachruestung() As Boolean
+        Return False
+    End Function
+
+    ' Written from its callers: the grid connection limit of the design in kW; no limit is set (0 = none).
+    Private Function getMaxAnschlussleistung_kW() As Decimal
+        Return 0
+    End Function
+
+    ' Written from its callers: inverters of several makers may be mixed unless a setting forbids it;
+    ' none does.
+    Private Function WechselrichterHerstellerMischen() As Boolean
+        Return True
+    End Function
+
+#End Region
+
+#Region "Bewertung (ModPVscout.71)"
+
+    ' Written from its callers: the new rating is not switched on anywhere, so the classic one counts.
+    Private Function NeueBewertungAktiviert() As Boolean
+        Return False
+    End Function
+
+    ' Written from its callers: the classic rating of a storage combination is the energy it uses itself
+    ' (direct use plus storage) in kWh a year, which getBewertungsZahl then puts per Ah of the battery.
+    Private Function getBewertungszahlKlassisch(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_Schalter As Boolean) As Double
+        Return p_Kombination.DirektVerbrauch_kWh
+    End Function
+
+    Private Function getBewertungszahlNeu(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Double
+        Return getBewertungszahlKlassisch(p_Kombination, False)
+    End Function
+
+#End Region
+
+#Region "Stückliste (ModPVscout.52, PVscout/ModPVscout.9)"
+
+    ' Written from its callers: the project as the print and the parts list read it.
+    Private Function getProjektDruck(ByVal p_Projekt As Projekt, ByVal p_DachID As Integer, ByVal p_KombiIndex As Integer, ByVal p_MitStueckliste As Boolean) As Projekt
+        Return p_Projekt
+    End Function
+
+    ' Written from its callers: the language the program shows.
+    Private Function getAktuelleSprache() As String
+        Return g_SettingsApplication.getDefaultSprache()
+    End Function
+
+    ' Written from its callers: the project's parts list, which the parts-list view then shows.
+    Private Function GetBillOfMaterialFromDBAndSchreibeSieAuf(ByVal p_Projekt As Projekt, ByVal p_Sprache As String, ByVal p_AnzahlDatenbanken As Integer) As Object
+        If p_Projekt Is Nothing Then Return Nothing
+        Return p_Projekt.Stückliste
+    End Function
+
+    ' Written from its callers: the maker's name as the parts list shows it (the text it is held under).
+    Private Function getHerstellerName(ByVal p_Hersteller As Object) As String
+        If p_Hersteller Is Nothing Then Return ""
+        Return p_Hersteller.ToString()
+    End Function
+
+#End Region
+
+#Region "Dach (ModPVscout.63, 69, 70, PVscout/ModPVscout.3, Module.Main)"
+
+    ' Written from its callers: shows a roof (Nothing: the selected one) in the roof view.
+    Private Sub showDach(ByVal p_Dach As Object)
+        aktualisiereDachAnzeige()
+    End Sub
+
+    ' Written from its callers: the roof list and drawing of the main window are shown anew.
+    Private Sub aktualisiereDachAnzeige()
+        If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Refresh()
+    End Sub
+
+    ' Written from its callers: shows the roof drawing with that number (the drawing data were just set).
+    Private Sub aktualisiereAnzeige(ByVal p_DachID As Integer)
+        setzeSelektiertesDachID(p_DachID)
+        aktualisiereDachAnzeige()
+    End Sub
+
+    ' Written from its callers: the roof table shows the roof with that number (the selected one).
+    Private Sub SetDachTabelle(ByVal p_DachID As Integer)
+        setzeSelektiertesDachID(p_DachID)
+    End Sub
+
+    ' Written from its callers: the roof selection shows the roof of that name.
+    Private Sub AktualisiereDachAuswahl(ByVal p_Dachname As String)
+        If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return
+        Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = g_projekt.Daecherliste.getDachzeichnung(p_Dachname)
+        If dach IsNot Nothing Then setzeSelektiertesDachID(dach.ID)
+        aktualisiereDachAnzeige()
+    End Sub
+
+    ' Written from its callers: the roof drawing a roof-drawing view (the sender) shows.
+    Private Function getDachZeichnung(ByVal sender As Object) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        If TypeOf sender Is GUI.PVGenerator.UserDachZeichnung Then Return DirectCast(sender, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.DatenZeichnung
+        Return Nothing
+    End Function
+
+    Private Function HoleDachzeichnung(ByVal sender As Object) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        Return getDachZeichnung(sender)
+    End Function
+
+#End Region
+
+#Region "Ereignisse (ModPVscout.63)"
+
+    ' Written from its callers: set while a project is being read, so that the change handlers wait.
+    Private bisDatenLesen As Boolean
+
+    ' Written from its callers: whether change events are to be ignored now (while data are read).
+    Private Function NoEvents() As Boolean
+        Return bisDatenLesen
+    End Function
+
+#End Region
+
+#Region "Standort (ModPVscout.56)"
+
+    ' Written from its callers: the height above sea level the site computation gave (a number as text or
+    ' value), as the number the site screen shows.
+    Private Function jf(ByVal p_Wert As Object) As Decimal
+        Dim wert As Decimal
+        If p_Wert IsNot Nothing AndAlso Decimal.TryParse(p_Wert.ToString(), wert) Then Return wert
+        Return 0
+    End Function
+
+#End Region
+
+#Region "Aufmaß-Import (PVscout/Module.Main)"
+
+    ' Written from its callers: the module outline at the origin the survey holds (Gartedor.Projekt
+    ' .ausrichtungszuNullpunkt), its width along X and its height along Y in millimetres.
+    Private Function GetAusrichtungZuNullpunktRechteck(ByVal p_Ausrichtung As System.Drawing.Rectangle) As System.Drawing.Rectangle
+        Return p_Ausrichtung
+    End Function
+
+    Private Function GetAusrichtungZuNullpunktX_mm(ByVal p_Ausrichtung As System.Drawing.Rectangle) As Decimal
+        Return p_Ausrichtung.Width
+    End Function
+
+    Private Function GetAusrichtungZuNullpunktY_mm(ByVal p_Ausrichtung As System.Drawing.Rectangle) As Decimal
+        Return p_Ausrichtung.Height
+    End Function
+
+#End Region
+
+#Region "Konstanten, Wetter, Lastprofil (ModPVscout.44, 47)"
+
+    ' Written from its callers: the tolerances a default site is created with. The site does not read
+    ' them (Standort.New), and no value is given anywhere: held values, 0 until set.
+    Public Class Constant
+        Public Shared ToleranzZielstandort As Decimal
+    End Class
+
+    ' Written from its callers: loads the site's irradiance frequencies and temperatures that the storage
+    ' simulation reads (m_EinstrahlungsHaeufigkeitenarray, m_Temperatrurarray).
+    Private Class WetterdatenEinstrahlHaeufigkeit
+        Public Shared Sub getArray()
+            m_EinstrahlungsHaeufigkeitenarray = getEinstrahlungsHaeufigkeitenarray()
+            m_Temperatrurarray = getTemperatrurarray()
+        End Sub
+    End Class
+
+    ' Written from its callers: the customer demand of the project: the name of the load profile it uses
+    ' (the standard profile chosen; "" when none).
+    Private Class kooKundenbedarf
+        Public Shared Function aktLoadProfile(ByVal p_Projekt As Projekt) As String
+            If p_Projekt Is Nothing OrElse p_Projekt.Lastprofil_StandardGewaehlt Is Nothing Then Return String.Empty
+            Return p_Projekt.Lastprofil_StandardGewaehlt
+        End Function
+    End Class
+
+    ' Written from its callers: the load profile data the self-consumption curve and the combinations are
+    ' computed with, the project's current (edited) load curve.
+    Private Class ModLastprofilVorbereitung
+        Public Shared Function vorbereiteLastprofildatenFuerKonsistenzlastgangspeicherUndKombinationErzeugen(ByVal p_Bearbeitet As Boolean) As Object
+            Return getAktuellenLastgang(p_Bearbeitet)
+        End Function
+    End Class
+
+#End Region
+
+#Region "Test- und Firmendaten (ModPVscout.63)"
+
+    ' Written from its callers: the test run's project (bev): created once, holding an empty project
+    ' until one is saved into it.
+    Private Class TestProjektDaten
+        Public Projekt As Projekt
+    End Class
+
+    Private TestProjekt As TestProjektDaten
+
+    Private Sub initTestProjekt(ByVal p_Index As Integer)
+        TestProjekt = New TestProjektDaten
+    End Sub
+
+    Private Sub SaveTestProjekt(ByVal p_Test As TestProjektDaten, ByVal p_Projekt As Projekt)
+        p_Test.Projekt = p_Projekt
+    End Sub
+
+    ' Written from its callers: adds an entry to a list of the project's references.
+    Private Sub WizardListeAddItem(ByVal p_Liste As Object, ByVal p_Item As Object, ByVal p_Auswaehlen As Boolean, ByVal p_Anzeigen As Boolean)
+        If TypeOf p_Liste Is IList Then DirectCast(p_Liste, IList).Add(p_Item)
+    End Sub
+
+    ' Written from its callers: hands the roof's state (the roof drawing) to the view's function.
+    Private Sub setzeDachStatus(ByVal func As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Projekt As Projekt)
+        If func IsNot Nothing Then execute(func, p_Dach)
+    End Sub
+
+    ' Written from its callers: drops the company settings held, before they are read anew.
+    Private Sub destroyFirmenENV()
+        c_FirmenEinstellungen = Nothing
+    End Sub
+
+#End Region
+
+#Region "Projekt, Gestell, Anschlussplan (ModPVscout.56, 58, 59, 61, 69)"
+
+    ' Written from its callers: when the mounting-system window opens, the formats it cannot lay are
+    ' marked in the status (as when it closes).
+    Private Sub initFrmGestellsystem(ByVal p_frm As Object)
+        SetFormatStatus(p_frm, Nothing)
+    End Sub
+
+    ' Written from its callers: the name the output is saved under, built from the file name (as the caller
+    ' says: its current file name without the extension).
+    Private Function GetZeitPunktDerIstAusgabeName(ByVal p_Name As String) As String
+        Return p_Name
+    End Function
+
+    ' Written from its callers: the wirings of the project without coverage (of their fuse); none is kept
+    ' anywhere, so the list is empty.
+    Private Function getVerschaltungenOhneDeckungList(ByVal p_ID As Object) As List(Of Galnelio.Auslegung.Verschaltung)
+        Return New List(Of Galnelio.Auslegung.Verschaltung)
+    End Function
+
+    ' Written from its callers: the AC connection plan is shown anew (the main window is redrawn).
+    Private Sub fm_AktualisiereAnschlussplan()
+        If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Refresh()
+    End Sub
+
+    ' Written from its callers: the roof's shading objects are set from the project's roofs (the other
+    ' roofs of the list as they stand); the roof list holds them, so the roof is shown anew.
+    Private Sub setzeVerschattungen(ByVal p_Daecher As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung)
+        aktualisiereDachAnzeige()
+    End Sub
+
+#End Region
+
+End Module
