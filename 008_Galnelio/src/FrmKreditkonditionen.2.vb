@@ -418,7 +418,7 @@ Partial Public Class FrmKreditkonditionen
         Me.Name = "FrmKreditkonditionen"
         Me.ShowIcon = True
         Me.ShowInTaskbar = True
-        Me.Text = ""
+        DirectCast(Me, System.Windows.Forms.Form).Text = ""
         Me.Controls.SetChildIndex(Me.buFrmBaseApply, 0)
         Me.Controls.SetChildIndex(Me.buFrmBaseOk, 0)
         Me.Controls.SetChildIndex(Me.buFrmBaseClose, 0)

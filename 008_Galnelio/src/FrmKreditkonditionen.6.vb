@@ -163,7 +163,7 @@ Partial Public Class FrmKreditkonditionen
     Private Sub SpeichereKreditKonditionen(PfadKreditkonditionen As String)
         ' The whole list is serialized in binary form to the fixed file
         ' Datenbank_Kreditkonditionen.dat under PfadDatenbanken.
-        ModPVscout.g_SerializerDatenbanken.startSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModMain.PfadDatenbanken, "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer, "Kreditkonditionen")
+        ModPVscout.g_SerializerDatenbanken.startSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer, "Kreditkonditionen")
     End Sub
 
     ''' <summary>
@@ -171,7 +171,7 @@ Partial Public Class FrmKreditkonditionen
     ''' </summary>
     Private Sub LadeKreditKonditionen()
         m_listeKonditionen = New List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition)
-        ModPVscout.g_SerializerDatenbanken.startDeSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModMain.PfadDatenbanken, "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer)
+        ModPVscout.g_SerializerDatenbanken.startDeSerialize(Of List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition))(Path.Combine(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), "Datenbank_Kreditkonditionen.dat"), m_listeKonditionen, Galnelio.Helper.XML.enumSerialisationType.binaer)
     End Sub
 
     Private Sub buFrmBaseClose_Click(sender As Object, e As EventArgs)

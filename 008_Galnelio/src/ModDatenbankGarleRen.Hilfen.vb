@@ -91,4 +91,38 @@ Partial Module ModDatenbankGarleRen
         m_DatenbankVerbindungOffen = False
     End Sub
 
+    ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia): the text of a text number in the set
+    ' language, as the program's language module gives it.
+    Private Class localisation
+        Public Shared ReadOnly lokalisierer As New Lokalisierer
+
+        Public Class Lokalisierer
+            Public Function Text(ByVal p_TextNr As Integer) As String
+                Return PVscout.Sprache.Sprache.getText(p_TextNr)
+            End Function
+        End Class
+    End Class
+
+    ' Written from its callers: an error of the database lookup goes to the trace log (as addFehlerLog).
+    Private Class Helfer
+        Public Class Logging
+            Public Shared Sub writeError(ByVal p_Text As String)
+                Trace.TraceError(p_Text)
+            End Sub
+        End Class
+    End Class
+
+    ' Written from its callers: the Garleren name a built flashing is named with, as text without
+    ' surrounding blanks.
+    Private Function getGarleRenNameNormiert(ByVal p_Garleren As Object) As String
+        If p_Garleren Is Nothing Then Return String.Empty
+        Return p_Garleren.ToString().Trim()
+    End Function
+
+    ' Written from its callers (getDatabaseProfileWelvotia, whose profile type is an Integer): the profile
+    ' types by name; no number is given anywhere, so the purlin holds the enum's first value.
+    Private Enum Profiltyp
+        Pfette
+    End Enum
+
 End Module

@@ -53,7 +53,7 @@ Partial Public Module ModPVscout
                     ' The rated power is divided by 1000 before it is stored as plant power, so
                     ' 9800 becomes 9.8.
                     g_projekt.getWirtschaftlichkeit.getAnlage.setAnlagenleistung(CDec(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).getLeistung(False) / 1000))
-                    g_projekt.getWirtschaftlichkeit.getAnlage.setSpezifischerErtrag(CInt(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getWetterdaten())))
+                    g_projekt.getWirtschaftlichkeit.getAnlage.setSpezifischerErtrag(CInt(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor())))
 
                     If DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen() Is Nothing = False Then
                         If DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen().Count > 0 Then

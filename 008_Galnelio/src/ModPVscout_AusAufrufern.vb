@@ -495,4 +495,111 @@ Partial Public Module ModPVscout
 
 #End Region
 
+#Region "Generatordaten der Dachzeichnung (PVscout/ModPVscout.3)"
+
+    ' Written from its callers: the generator data the roof-drawing view works with: the data set it was
+    ' initialised with, the roof drawing handed over last (with the title the menu shows) and its label.
+    Private Class GeneratorDialog
+        Public Daten As Object
+        Public Bezeichnung As String = String.Empty
+        Public Dachzeichnung As GeneratorDach
+
+        Public Sub Initialisieren(ByVal p_Daten As Object)
+            Daten = p_Daten
+        End Sub
+    End Class
+
+    ' Written from its callers: a roof drawing as the roof-drawing menu shows it, under its name as title.
+    Private Class GeneratorDach
+        Public Daten As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        Public Titel As String = String.Empty
+    End Class
+
+    Private g_dlgGenerator As New GeneratorDialog
+
+    ' Written from its callers: the generator data a new drawing starts with, a new roof drawing's data.
+    Private ReadOnly Property StandardGeneratorDaten As Object
+        Get
+            Return New PVscout.Dachzeichnung.DatenDachzeichnung
+        End Get
+    End Property
+
+    ' Written from its callers: the roof drawing of the view becomes the generator's drawing and is handed
+    ' to the view's function.
+    Private Sub UebertrageGeneratorDaten(ByVal func As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Projekt As Projekt)
+        If p_Dach Is Nothing Then
+            g_dlgGenerator.Dachzeichnung = Nothing
+        Else
+            g_dlgGenerator.Dachzeichnung = New GeneratorDach With {.Daten = p_Dach, .Titel = p_Dach.Name}
+        End If
+        If func IsNot Nothing Then execute(func, p_Dach)
+    End Sub
+
+#End Region
+
+#Region "Stückliste, Speichern, Datenbanken (PVscout/ModPVscout.9, 46, 58, ModPVscout_Datenbanken)"
+
+    ' Written from its callers: the parts-list print and its preview hand the project's parts list to the
+    ' parts-list export (starteStuecklistenExport, the full list, not the order list).
+    Private Sub startBillOfMatierialsExport(ByVal p_Projekt As Projekt, ByVal p_Vorschau As Boolean, ByVal p_Bestellliste As Boolean, ByVal p_Schalter As Boolean, ByVal p_MitPreisen As Boolean)
+        If p_Projekt Is Nothing Then Return
+        starteStuecklistenExport(p_Bestellliste)
+    End Sub
+
+    ' Written from its callers (getNennleistungMsgObjekt): whether the AC side limits the PV power; the
+    ' project holds no such choice, so the DC side is reported.
+    Friend Function JaNein(ByVal p_Projekt As Projekt) As Boolean
+        Return False
+    End Function
+
+    ' Written from its callers: saves the project's design (its combinations) under the project's key
+    ' in the folder given, in the form given.
+    Private Class Auslegungsdaten
+        Public Shared Sub SpeichernAuslegung(ByVal p_Pfad As String, ByVal p_Key As Object, ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType, ByVal p_Ueberschreiben As Boolean)
+            If g_projekt Is Nothing OrElse g_projekt.Auslegung Is Nothing Then Return
+            Galnelio.Helper.XML.Serialisation(Of Galnelio.Auslegung.Kombination.DataList).startSerialize(IO.Path.Combine(p_Pfad, CStr(p_Key)), g_projekt.Auslegung, p_Typ, True)
+        End Sub
+    End Class
+
+    ' Written from its callers: the raw site data of an ID from a second source; there is none besides
+    ' the project site database, so nothing is found.
+    Private Function getWolfRohdaten(ByVal p_KompletteID As String) As Object
+        Return Nothing
+    End Function
+
+    ' Written from its callers: the article of the DC optimizer database of a model (its type text).
+    Private Class DatabaseAktualisieren
+        Private Shared m_Instanz As New DatabaseAktualisieren
+
+        Public Shared Function getInstance() As DatabaseAktualisieren
+            Return m_Instanz
+        End Function
+
+        Public Function getArtikelByModel(ByVal p_Model As Object) As Object
+            If p_Model Is Nothing OrElse getDCOptimizerDatabase() Is Nothing Then Return Nothing
+            For Each optimierer As Galnelio.Artikel.DCOptimizer In getDCOptimizerDatabase()
+                If optimierer.Typ = p_Model.ToString() Then Return optimierer
+            Next
+            Return Nothing
+        End Function
+    End Class
+
+#End Region
+
+#Region "Verkabelung (ModPVscout.55)"
+
+    ' Written from its callers: the loss of a cable route in percent of the string's power per metre of
+    ' route (the caller sets its length to 1 m): at the module's MPP, P_V / P = I·R / U with the route's
+    ' resistance (both conductors) and the string voltage of the modules at that tracker.
+    Private Function calcEnergieverluste_ProzentproMeterinkWh(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_Strecke As Galnelio.Auslegung.Verkabelung.Strecke, ByVal p_startId As Object, ByVal p_endId As Object, ByVal p_Temperaturen As List(Of Double), ByVal p_Einstrahlung As List(Of Integer), ByVal p_Index As Integer) As Double
+        If p_Verschaltung Is Nothing OrElse p_Strecke Is Nothing Then Return 0
+        Dim modul As Galnelio.Artikel.PVModul = p_Verschaltung.getPVModulAnMPPT(p_Index)
+        If modul Is Nothing Then Return 0
+        Dim spannung_V As Double = CDbl(modul.Umpp_V) * p_Verschaltung.getModuleProStringAmMPPT(p_Index)
+        If spannung_V <= 0 Then Return 0
+        Return CDbl(modul.Impp_A) * CDbl(p_Strecke.getWiderstand_Ohm()) / spannung_V * 100
+    End Function
+
+#End Region
+
 End Module

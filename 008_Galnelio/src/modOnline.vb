@@ -276,7 +276,7 @@ Friend Module ModOnline
             Dim link As String = ModWeb.getUrl(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(285588), postData)
 
             'Anzahl lesen
-            anzInternet = CInt(ModWeb.getHTTPResponse(link, Nothing, Nothing, False, "", "", "", "", 0, False, "", ""))
+            anzInternet = CInt(ModWeb.getHTTPResponse(link, Nothing, Nothing, Nothing, False, "", "", 0, False))
 
             ' A non-numeric response makes CInt throw. That is caught below and leaves
             ' r_anzNeueStandorteInternet unchanged.

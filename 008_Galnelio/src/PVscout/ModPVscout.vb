@@ -21,7 +21,7 @@ Partial Public Module ModPVscout
         Dim msgObjektSpeicherError As New StatusMonitor.Objekt(StatusMonitor.Message.DACHZEICHNUNG_PV_SPEICHER_NICHT_MOEGLICH, StatusMonitor.Farbe.OK, StatusMonitor.Show.ALWAYS)
         ' g_projekt must be set before this call. No roof drawing gives no message at all, while a
         ' missing or empty module distribution gives the storage error message.
-        If g_projekt.Dachzeichnung = String.Empty Then
+        If g_projekt.Dachzeichnung Is Nothing OrElse g_projekt.Dachzeichnung.Count = 0 Then
             Return Nothing
         End If
         If p_AbschaetzungDachFlaecheErgebnis Is Nothing Then
@@ -40,7 +40,7 @@ Partial Public Module ModPVscout
 
         For Each dAusrichtung In CType(p_AbschaetzungDachFlaecheErgebnis, AbschaetzungDachFlaecheErgebnis).ModulVerteilung
             ' Sums AnzahlModule × Leistung / 1000, for example 20 × 400 = 8.0.
-            dcAnzahlModule += CType(dAusrichtung.AnzahlModule * dAusrichtung.IPVModul.Leistung / 1000, Double)
+            dcAnzahlModule += CType(dAusrichtung.AnzahlModule * CType(dAusrichtung.IPVModul, Galnelio.Artikel.PVModul).Leistung / 1000, Double)
         Next
         ' Math.Round rounds to even, so 8.5 becomes 8 and 8.51 becomes 9.
         dcAnzahlModule = Math.Round(dcAnzahlModule)
@@ -272,10 +272,10 @@ Partial Public Module ModPVscout
             End If
             ArtikelA.Bemerkung = lsZeilenInhalt(14)
             If Not String.IsNullOrEmpty(lsZeilenInhalt(15)) Then
-                ArtikelA.Preis = CDbl(lsZeilenInhalt(15))
+                ArtikelA.Preis = CDec(lsZeilenInhalt(15))
             End If
 
-            ArtikelA.Hersteller = New Galnelio.Datentypen.ArtikelText(lsZeilenInhalt(3), lsZeilenInhalt(4), lsZeilenInhalt(5), lsZeilenInhalt(6), lsZeilenInhalt(7), String.Empty)
+            ArtikelA.Hersteller = New Galnelio.Datentypen.ArtikelText(lsZeilenInhalt(3), lsZeilenInhalt(4), lsZeilenInhalt(5), lsZeilenInhalt(6), lsZeilenInhalt(7), String.Empty).ToString()
             ArtikelA.Beschreibung = New Galnelio.Datentypen.ArtikelText(lsZeilenInhalt(8), lsZeilenInhalt(9), lsZeilenInhalt(10), lsZeilenInhalt(11), lsZeilenInhalt(12), String.Empty)
             ArtikelA.Herstellercode = lsZeilenInhalt(2)
 
