@@ -94,9 +94,9 @@ Partial Module ModDatenbankGarleRen
     ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia): the text of a text number in the set
     ' language, as the program's language module gives it.
     Private Class localisation
-        Public Shared ReadOnly lokalisierer As New Lokalisierer
+        Public Shared ReadOnly lokalisierer As New TextQuelle
 
-        Public Class Lokalisierer
+        Public Class TextQuelle
             Public Function Text(ByVal p_TextNr As Integer) As String
                 Return PVscout.Sprache.Sprache.getText(p_TextNr)
             End Function

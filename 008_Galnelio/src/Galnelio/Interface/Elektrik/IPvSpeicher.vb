@@ -16,6 +16,13 @@ Namespace Galnelio.Interface.Elektrik
         Property StundenZyklusSOC As Double
         Function getNennleistung_w() As Double
         Function getIstDeaktiviert() As Boolean
+        ' Written from their callers (the roof-area estimate, modPVscout.43): the values a simulated storage
+        ' is set up with.
+        Sub setLadezustand_Prozent(ByVal p_Ladezustand_Prozent As Double)
+        Sub setMaxLeistung_w(ByVal p_MaxLeistung_w As Double)
+        Sub setLadewirkungsgrad(ByVal p_Ladewirkungsgrad As Double)
+        Sub setEntladewirkungsgrad(ByVal p_Entladewirkungsgrad As Double)
+        Sub setBezeichnung(ByVal p_Bezeichnung As String)
     End Interface
 
 End Namespace
