@@ -208,7 +208,7 @@ Partial Public Module ModPVscout
                                     strangIndex = g_projekt.Dachzeichnung.getStrangIndex(stringNummer, obj.ID)
 
                                     ' Schreiben der Strangverschaltung in die Dachzeichnung
-                                    Galnelio.Dachzeichnung.Data.Dachzeichnung.strangVerschaltungSchreibeKombination(sortierteStrangVerschaltung(strangIndex), Galnelio.Typ.Richtung.LINKS, obj.PvModule(idx), CInt(obj.PVModul.Breite), CInt(obj.PVModul.Hoehe))
+                                    Galnelio.Dachzeichnung.Data.Dachzeichnung.strangVerschaltungSchreibeKombination(sortierteStrangVerschaltung(strangIndex), Galnelio.Typ.Richtung.LINKS, obj.PvModule(idx), CInt(obj.PVModul.Breite_mm), CInt(obj.PVModul.Laenge_mm))
 
                                 End If
 

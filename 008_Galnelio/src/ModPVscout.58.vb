@@ -309,11 +309,10 @@ Partial Public Module ModPVscout
       End While
    End Sub
    Private Sub testeWirtschaftlichkeit(ByVal sender As Object, ByVal e As Object, ByRef p_tester As Boolean)
-      ' AndAlso stops at the first Nothing, so each cast only runs on a value already checked. The
-      ' economics page also has to be one of the company's enabled menu items.
+      ' AndAlso stops at the first Nothing. The economics data entered are the project data of the
+      ' economics project (WirtProjektdaten). The economics page also has to be one of the company's enabled menu items.
       p_tester = (g_projekt.Wirtschaftlichkeit IsNot Nothing AndAlso
-         CType(g_projekt.Wirtschaftlichkeit, DatenWirtschaftlichkeit).DatenEingabeWirtschaftlichkeit IsNot Nothing AndAlso
-         CType(CType(g_projekt.Wirtschaftlichkeit, DatenWirtschaftlichkeit).DatenEingabeWirtschaftlichkeit, DatenEingabeWirtschaftlichkeit).DatenAlleWirtschaftlichkeiten IsNot Nothing AndAlso
+         g_projekt.Wirtschaftlichkeit.WirtProjektdaten IsNot Nothing AndAlso
          c_FirmenEinstellungen.menuePunkte.Contains(CType(navigationsItemListe.Item(MenuePunkt.Wirtschaftlichkeit), FirmenEinstellungen.NavigationsItem)))
    End Sub
 

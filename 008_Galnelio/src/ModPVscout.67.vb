@@ -259,7 +259,7 @@ Partial Public Module ModPVscout
             Return String.Empty
         End If
 
-        Return getAktuellesDach().PVModul.Bezeichnung
+        Return getAktuellesDach().PVModul.Typ
     End Function
 
     Public Function getAnwenderdaten() As Galnelio.Kontakt.Anwenderdaten

@@ -22,4 +22,16 @@ Public Enum ArtDerVerblechung
     AblaufanschlageckeLinks
     AblaufanschlageckeRechts
     AblaufblechUntendrunter
+    ' Written from their callers (the flashing lookup of ModDatenbankGarleRen): the flashing kinds of the
+    ' Garleren roof systems, by name.
+    OBERE
+    SEITEN
+    DICHTHAND
+    BBR_ICH_HABS_Nicht_Farbe
+    BBR_ICH_HABS_NICHT_VZMK
+    ClickUndTich_VZMK
+    ClickUndTich_lackiert
+    BBR_ICH_HABS_CLICK_TYP
+    FFH
+    VKF_28mm_Nr9
 End Enum

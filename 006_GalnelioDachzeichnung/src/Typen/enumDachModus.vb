@@ -8,4 +8,6 @@ Public Enum enumDachModus
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
     GRUNDFLAECHE
+    ' Written from its callers (ModPVscout.58 g_dlgMain_RoofSelectedChanged): the roof is being edited.
+    Bearbeiten
 End Enum

@@ -22,7 +22,7 @@ Partial Public Module ModPVscout
         ' A roof that is Nothing is ignored.
         If (p_Dach IsNot Nothing) Then
 
-            p_Dach.StrangverschaltungZuruecksetzen()
+            p_Dach.SetzeGesamteStrangVerschaltungZurueck()
 
         End If
     End Sub
@@ -155,7 +155,7 @@ Partial Public Module ModPVscout
 
             Try
 
-                g_projekt.Daecher.aktualisiereDach(dachZeichnung.Dachzeichnung.Kopie(dachZeichnung.Dachzeichnung.ID, False, True))
+                g_projekt.Daecher.aktualisiereDach(dachZeichnung.Dachzeichnung.getDatenDachzeichnung(dachZeichnung.Dachzeichnung.DatenZeichnung, False, True))
                 AktualisiereDachAuswahl(dachZeichnung.Dachzeichnung.Name)
 
             Catch ex As Exception

@@ -46,7 +46,7 @@ Namespace Global
                 ' code below assumes m_dachzeichnung_Dachzeichnung is set after that call.
                 If GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) IsNot Nothing AndAlso TypeOf GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) Is GUI.PVGenerator.UserDachZeichnung Then
                     If CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung IsNot Nothing Then
-                        g_projekt.Auslegung.DatenDachzeichnung = CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.getDatenDachzeichnung(CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.Daten, False, True)
+                        g_projekt.Auslegung.DatenDachzeichnung = CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.getDatenDachzeichnung(CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.DatenZeichnung, False, True)
                         aktualisiereAnzeige(0)
                     Else
                         Dim l_DatenDachzeichnung As New PVscout.Dachzeichnung.DatenDachzeichnung
@@ -118,10 +118,10 @@ Namespace Global
                     l_ListeModulPunkte.Add(New System.Drawing.PointF((m_Modul.PositionInMM.X - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke() * 1000) / 1000, (m_Modul.PositionInMM.Y - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke() * 1000 - GetAusrichtungZuNullpunktY_mm(p_GartedorProjekt.ausrichtungszuNullpunkt)) / 1000))
 
                     Dim l_PVModul As New Galnelio.Dachzeichnung.Data.PVModul
-                    l_PVModul.Index = l_IndexPVModul
+                    l_PVModul.ID = l_IndexPVModul
                     l_PVModul.Name = CStr(l_IndexPVModul)
                     l_PVModul.ListeEckpunkteVonLinksUnten_m = l_ListeModulPunkte
-                    l_PVModul.Hochformat = l_Hochformat
+                    l_PVModul.Hochkant = l_Hochformat
                     CType(m_dachzeichnung_Dachzeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListePVModule.Add(l_PVModul)
                     l_IndexPVModul += 1
                 Next
@@ -140,7 +140,7 @@ Namespace Global
 
             ' When another view is active, only the data changes and nothing is redrawn.
             If GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) IsNot Nothing AndAlso TypeOf GetAktiveAnsicht(GetMainFrame(GetHauptdialog())) Is GUI.PVGenerator.UserDachZeichnung Then
-                CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.refreshOutput(m_dachzeichnung_Dachzeichnung)
+                CType(GetAktiveAnsicht(GetMainFrame(GetHauptdialog())), GUI.PVGenerator.UserDachZeichnung).Zeichnung.AktualisiereDach(m_dachzeichnung_Dachzeichnung)
             End If
         End Sub
 

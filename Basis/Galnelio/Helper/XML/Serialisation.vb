@@ -153,6 +153,16 @@ Namespace Galnelio.Helper
                 End If
             End Sub
 
+            ''' <summary>
+            ''' Liest das Objekt aus seiner Datei (getDateiname) im Programmordner; Nothing, wenn es
+            ''' keine gibt. Geschrieben aus den Aufrufern (ModPVscout.63 erzeugeFirmenEinstellungen).
+            ''' </summary>
+            Public Shared Function Deserialize() As T
+                Dim l_Objekt As T = Nothing
+                startDeSerialize(AppDomain.CurrentDomain.BaseDirectory, l_Objekt)
+                Return l_Objekt
+            End Function
+
             Public Shared Function getMeldungDateiDefekt(ByVal p_Datei As String) As String
                 Return "Die Datei '" & p_Datei & "' ist defekt und kann nicht gelesen werden."
             End Function
