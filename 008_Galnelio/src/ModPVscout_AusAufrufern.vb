@@ -602,4 +602,236 @@ Partial Public Module ModPVscout
 
 #End Region
 
+#Region "Anzeige- und Funktionsschalter der Seiten (GUI/Auslegung, GUI/PVSpeicher, Gestellsystem-Seiten)"
+
+    ' Written from their callers: switches of the pages that no setting holds; held values, False (as .NET
+    ' gives them) until set: the new page design, the dimensioning filter and the grid-protection check of
+    ' the inverter filter, the extended view of the rewiring, the colour marking of the storage list, the
+    ' expert mode of the mounting-system pages.
+    Public NewGUIDesign As Boolean
+    Public ExpertenModus As Boolean
+    Private m_DimensionierungsfilterAktiv As Boolean
+    Private m_NetzschutzpruefungAktiv As Boolean
+    Private m_ErweiterteAnsicht As Boolean
+    Private m_FarbmarkierungAktiv As Boolean
+
+    Public Function istDimensionierungsfilterAktiv() As Boolean
+        Return m_DimensionierungsfilterAktiv
+    End Function
+
+    Public Function istNetzschutzpruefungAktiv() As Boolean
+        Return m_NetzschutzpruefungAktiv
+    End Function
+
+    Public Function isErweiterteAnsicht() As Boolean
+        Return m_ErweiterteAnsicht
+    End Function
+
+    Public Function isFarbmarkierungAktiv() As Boolean
+        Return m_FarbmarkierungAktiv
+    End Function
+
+    ' Written from its callers: the inverter filter is shown on the design page (no setting hides it).
+    Public Function zeigeWechselrichterFilter() As Boolean
+        Return True
+    End Function
+
+    ' Written from its callers: the monitoring of the rewiring follows the monitoring switch of the style.
+    Public Function isMonitorAktiv() As Boolean
+        Return ModStyleVerwaltung.MonitoringAktiv()
+    End Function
+
+    ' Written from its callers: the pages are built once the main window exists.
+    Public Function isGuiInitialisiert() As Boolean
+        Return getDlgMainWithinModule() IsNot Nothing
+    End Function
+
+    ' Written from its callers: the project holds a storage (storage articles are chosen for it).
+    Public Function istSpeicherImProjekt() As Boolean
+        Return g_projekt IsNot Nothing AndAlso g_projekt.GewaehltePVSpeicherArtikelnummern IsNot Nothing AndAlso g_projekt.GewaehltePVSpeicherArtikelnummern.Count > 0
+    End Function
+
+    ' Written from its callers: storage is chosen together with inverter packages when the package
+    ' database holds any.
+    Public Function istWechselrichterpaketAuswahl() As Boolean
+        Return getWechselrichterpakete() IsNot Nothing AndAlso getWechselrichterpakete().Count > 0
+    End Function
+
+    ' Written from its callers: monthly values of the yield are there when the site's irradiance
+    ' frequencies are; daily values are not held.
+    Public Function isMonatswerteVerfuegbar() As Boolean
+        Return getEinstrahlungsHaeufigkeitenarray() IsNot Nothing
+    End Function
+
+    Public Function isTageswerteVerfuegbar() As Boolean
+        Return False
+    End Function
+
+    ' Written from its callers: the target load curve the storage presentation shows, the project's one.
+    Public Function getELZielLastgang(ByVal p_Bearbeitet As Boolean) As Object
+        Return getAktuellenLastgang(p_Bearbeitet)
+    End Function
+
+    ' Written from its callers: the window of the inverter database keeps no size of its own; nothing to store.
+    Public Sub StoreDimensions()
+    End Sub
+
+    ' Written from its callers (Zenlalio's mounting-system page): the standard height of a stand; no value
+    ' is given anywhere: 0 until set.
+    Public StandardAufstaenderungHoehe As Integer
+
+    Public Function getStandardAufstaenderungHoehe() As Integer
+        Return StandardAufstaenderungHoehe
+    End Function
+
+    ' Written from its callers (Obrotor's mounting-system page, which reads the region of the project's
+    ' postcode otherwise): the postcode region, the first digit of the customer's postcode; 0 without one.
+    Public Function getRegion() As Integer
+        If g_projekt Is Nothing OrElse g_projekt.getKunde() Is Nothing Then Return 0
+        Dim plz As String = CStr(g_projekt.getKunde().PLZ)
+        If String.IsNullOrEmpty(plz) OrElse Not Char.IsDigit(plz(0)) Then Return 0
+        Return CInt(Char.GetNumericValue(plz(0)))
+    End Function
+
+    ' Written from its callers: the texts of the storage pages in the set language.
+    Public ReadOnly lang As New Sprachtexte
+
+    Public Class Sprachtexte
+        Public Function trans(ByVal p_Text As String) As String
+            Return PVscout.Sprache.Sprache.getText(p_Text)
+        End Function
+    End Class
+
+    ' Written from its callers: the display that a storage calculation runs (the wait cursor of the main
+    ' window from Starten to Beenden).
+    Public Class BerechnungsAnzeige
+        Public Sub Starten()
+            If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Cursor = System.Windows.Forms.Cursors.WaitCursor
+        End Sub
+
+        Public Sub Beenden()
+            If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Cursor = System.Windows.Forms.Cursors.Default
+        End Sub
+    End Class
+
+    Private ReadOnly m_BerechnungsAnzeige As New BerechnungsAnzeige
+
+    Public Function getBerechnungsAnzeige() As BerechnungsAnzeige
+        Return m_BerechnungsAnzeige
+    End Function
+
+    ' Written from their callers: the licence switches the pages ask for. They read the licence state the
+    ' licence code holds (full version only with a valid licence); nothing is unlocked without one.
+    Public Class ModulLizenz
+        Public ReadOnly Property ZiegelRasterFreigeschaltet As Boolean
+            Get
+                Return Galnelio.Lizenz.LizenzInfo.istVollversion() AndAlso ModStyleVerwaltung.ZiegelRasterAktiv()
+            End Get
+        End Property
+
+        Public Function isZusatzFunktionEnabled(ByVal p_Funktion As ZusatzFunktion) As Boolean
+            Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+        End Function
+    End Class
+
+    Public ReadOnly g_modulare_lizenz As New ModulLizenz
+
+    Public Function getLizenz() As ModulLizenz
+        Return g_modulare_lizenz
+    End Function
+
+#End Region
+
+#Region "Diagramme und Modulverteiler (GUI/Auslegung, GUI/PVSpeicher, Galnelio/Verschaltung.8)"
+
+    ' Written from its callers: the smallest module distributor of the database that takes the strings of
+    ' one distributor (its inputs); Nothing when none does. The distributors hold no mirrored variant.
+    Public Function getGeeignetenModulverteiler(ByVal p_Strangzahl As Integer, ByVal p_Gespiegelt As Boolean, ByVal p_Schalter As Boolean) As Object
+        Dim geeignet As PVscout.Artikel.Modulverteiler = Nothing
+        If getModulverteilerDatabase() Is Nothing Then Return Nothing
+        For Each verteiler As PVscout.Artikel.Modulverteiler In getModulverteilerDatabase()
+            If verteiler.anzahlEingaenge < p_Strangzahl Then Continue For
+            If geeignet Is Nothing OrElse verteiler.anzahlEingaenge < geeignet.anzahlEingaenge Then geeignet = verteiler
+        Next
+        Return geeignet
+    End Function
+
+    ' Written from its callers: the monthly distribution of the yield as a bar picture of the size given:
+    ' each month's share of the year, in proportion to the site's monthly mean irradiance.
+    Public Function GetDiagrammMonatsverteilungDesErtrages(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer) As System.Drawing.Image
+        Dim werte(11) As Double
+        If g_projekt IsNot Nothing AndAlso g_projekt.Standort IsNot Nothing AndAlso g_projekt.Standort.EingangsdatenEinstrahlungMonatsmittel_W IsNot Nothing Then
+            For i As Integer = 0 To Math.Min(11, g_projekt.Standort.EingangsdatenEinstrahlungMonatsmittel_W.Length - 1)
+                werte(i) = CDbl(g_projekt.Standort.EingangsdatenEinstrahlungMonatsmittel_W(i))
+            Next
+        End If
+        Return zeichneBalkendiagramm(p_Breite, p_Hoehe, werte)
+    End Function
+
+    ' Written from its callers: how a combination's energy is used, as a pie picture of the size given:
+    ' used directly, fed into the grid, lost in the storage.
+    Public Function GetDiagrammPiechart(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer, ByVal p_Kombination As Object, ByVal p_Schalter As Boolean) As System.Drawing.Image
+        Return GetDiagrammEigenverbrauch(p_Breite, p_Hoehe, p_Kombination, p_Schalter)
+    End Function
+
+    Public Function GetDiagrammEigenverbrauch(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer, ByVal p_Kombination As Object, ByVal p_Schalter As Boolean) As System.Drawing.Image
+        Dim werte As Double() = {0, 0, 0}
+        If TypeOf p_Kombination Is Galnelio.Auslegung.Kombination.Data Then
+            Dim kombi As Galnelio.Auslegung.Kombination.Data = DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data)
+            werte = New Double() {kombi.DirektVerbrauch_kWh, kombi.EingespeistNetz_kWh, kombi.SpeicherVerluste_kWh}
+        End If
+        Return zeichneKreisdiagramm(p_Breite, p_Hoehe, werte)
+    End Function
+
+    Private ReadOnly c_DiagrammFarben As System.Drawing.Color() = {System.Drawing.Color.SteelBlue, System.Drawing.Color.Orange, System.Drawing.Color.Gray}
+
+    Private Function zeichneBalkendiagramm(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer, ByVal p_Werte As Double()) As System.Drawing.Image
+        Dim bild As New System.Drawing.Bitmap(Math.Max(1, p_Breite), Math.Max(1, p_Hoehe))
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bild)
+            g.Clear(System.Drawing.Color.White)
+            Dim max As Double = 0
+            For Each wert As Double In p_Werte
+                max = Math.Max(max, wert)
+            Next
+            If max <= 0 Then Return bild
+            Dim balkenBreite As Single = CSng(bild.Width / p_Werte.Length)
+            For i As Integer = 0 To p_Werte.Length - 1
+                Dim hoehe As Single = CSng(p_Werte(i) / max * (bild.Height - 2))
+                g.FillRectangle(System.Drawing.Brushes.SteelBlue, i * balkenBreite + 1, bild.Height - hoehe, Math.Max(1, balkenBreite - 2), hoehe)
+            Next
+        End Using
+        Return bild
+    End Function
+
+    Private Function zeichneKreisdiagramm(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer, ByVal p_Werte As Double()) As System.Drawing.Image
+        Dim bild As New System.Drawing.Bitmap(Math.Max(1, p_Breite), Math.Max(1, p_Hoehe))
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bild)
+            g.Clear(System.Drawing.Color.White)
+            Dim summe As Double = 0
+            For Each wert As Double In p_Werte
+                summe += Math.Max(0, wert)
+            Next
+            If summe <= 0 Then Return bild
+            Dim seite As Integer = Math.Max(1, Math.Min(bild.Width, bild.Height) - 2)
+            Dim kreis As New System.Drawing.Rectangle((bild.Width - seite) \ 2, (bild.Height - seite) \ 2, seite, seite)
+            Dim start As Single = -90
+            For i As Integer = 0 To p_Werte.Length - 1
+                Dim winkel As Single = CSng(Math.Max(0, p_Werte(i)) / summe * 360)
+                Using pinsel As New System.Drawing.SolidBrush(c_DiagrammFarben(i Mod c_DiagrammFarben.Length))
+                    g.FillPie(pinsel, kreis, start, winkel)
+                End Using
+                start += winkel
+            Next
+        End Using
+        Return bild
+    End Function
+
+#End Region
+
 End Module
+
+' Written from its callers (GUI/UserFilterWechselrichter: ZusatzFunktion.EINSPEISE_REGELUNG): the additional
+' functions a licence may unlock.
+Public Enum ZusatzFunktion
+    EINSPEISE_REGELUNG
+End Enum
