@@ -187,7 +187,7 @@ Partial Public Module ModPVscout
                         For Each itm As PVscout.Dachzeichnung.DatenDachzeichnung In CType(g_projekt.Dachzeichnung, DaecherListe)
                             ' Old orientation results are cleared on every roof before any strings
                             ' are written, so roofs not reached below keep no stale assignment.
-                            itm.DeleteModulAusrichtungenResult()
+                            itm.SetzeGesamteStrangVerschaltungZurueck()
                         Next
 
                         sortierteStrangVerschaltung = Galnelio.Dachzeichnung.Data.Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails(CType(p_kombi, Galnelio.Interface.Strangverschaltung.Kombination.IData))
@@ -201,7 +201,7 @@ Partial Public Module ModPVscout
                                 ' orientation.
                                 If obj.PvModule(idx).Count > 0 Then
 
-                                    stringNummer = CInt(obj.PvModule(idx)(0).getStringNummer(obj.Ausrichtung))
+                                    stringNummer = CInt(obj.PvModule(idx)(0).StrangNummerFortlaufend)
                                     ' Any exception from here on, such as a strand index missing
                                     ' from the sorted list, is swallowed and leaves the remaining
                                     ' roofs unwritten.

@@ -103,7 +103,7 @@ Partial Module ModPVscout
     ''' </summary>
     Public Function VerpackungseinheitUeberschreiben(p_item As Galnelio.Stueckliste.BillOfMaterialsItem) As String
         If p_item.Anzahl <> 1 Then
-            If p_item.Artikel.Einheit = Galnelio.Typ.Unit.STUECK AndAlso p_item.Artikel.Verpackung.Verpackungseinheit IsNot Nothing Then
+            If p_item.Artikel.Einheit = Galnelio.Typ.Unit.STUECK AndAlso p_item.Artikel.Verpackungseinheit <> 1 Then
                 Return "noLanguage"
             End If
         End If

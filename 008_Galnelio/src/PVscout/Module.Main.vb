@@ -62,8 +62,8 @@ Namespace Global
             End If
 
             'Größe des Daches festlegen
-            m_dachzeichnung_Dachzeichnung.Breite_mm = CDec((p_GartedorProjekt.getGroessteXWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke()) * 1000)
-            m_dachzeichnung_Dachzeichnung.Laenge_mm = CDec((p_GartedorProjekt.getGroessteYWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke()) * 1000)
+            m_dachzeichnung_Dachzeichnung.DachAbmessung_b_mm = CDec((p_GartedorProjekt.getGroessteXWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenXWertInListeDachEckpuntke()) * 1000)
+            m_dachzeichnung_Dachzeichnung.DachLaenge_mm = CDec((p_GartedorProjekt.getGroessteYWertInListeDachEckpuntke() - p_GartedorProjekt.getKleinstenYWertInListeDachEckpuntke()) * 1000)
 
             'Die Dachpunkte werden jetzt gespeichert
             CType(m_dachzeichnung_Dachzeichnung, Galnelio.Dachzeichnung.Data.Dachzeichnung).ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint)
