@@ -109,3 +109,162 @@ Namespace Galnelio.Auslegung.Kombination
     End Class
 
 End Namespace
+
+Namespace Galnelio.Auslegung.UebergabeParameter
+
+    ''' <summary>
+    ''' Übergabeparameter der DC-Optimierersuche (ModPVscout.DCOptimierer): Wechselrichter, PV-Modul, die
+    ''' möglichen Optimierer und die kleinste Modulzahl eines Strangs. Geschrieben aus den Aufrufern.
+    ''' </summary>
+    Public Class UebergabeParamerter_DCOptimierer
+        Public m_Wechselrichter As Global.PVscout.Artikel.Wechselrichter
+        Public m_PVModul As Galnelio.Artikel.PVModul
+        Public m_listeVonDCOptimierer As List(Of Galnelio.Interface.Elektrik.IDCOptimierer)
+        Public m_MinAnzahlModule As Integer
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Auslegung.[Module].Suche
+
+    ''' <summary>
+    ''' Die Optimierersuche, die die Verschaltungssuche für einen Wechselrichter und ein Modul aufruft
+    ''' (ModPVscout.DCOptimierer). Geschrieben aus den Aufrufern.
+    ''' </summary>
+    Public Delegate Function DCOptimierer(ByVal p_Parameter As Galnelio.Auslegung.UebergabeParameter.UebergabeParamerter_DCOptimierer) As Galnelio.Interface.Elektrik.IDCOptimierer
+
+End Namespace
+
+Namespace Galnelio.Auslegung.Kombination
+
+    ''' <summary>
+    ''' Speicherrechnung einer Kombination mit einem PV-Speicher (ModPVscout.45): Schritt für Schritt des
+    ''' Erzeugungslastgangs (W je Zeitschritt) gegen den Verbrauchslastgang deckt die Erzeugung zuerst den
+    ''' Verbrauch, der Überschuss lädt den Speicher (bis zu seiner nutzbaren Kapazität, mit dem
+    ''' Ladewirkungsgrad), der Rest geht ins Netz; fehlender Verbrauch wird aus dem Speicher (mit dem
+    ''' Entladewirkungsgrad), dann aus dem Netz gedeckt. Das Ergebnis ist eine Kopie der Kombination mit
+    ''' Direktverbrauch, Einspeisung, Bezug, Speicherverlusten, Eigenverbrauchsquote und Autarkiegrad.
+    ''' Geschrieben aus den Aufrufern.
+    ''' </summary>
+    Public Class BerechneAkku
+
+        Private ReadOnly m_Kombination As Data
+        Private ReadOnly m_Erzeugung As List(Of Double)
+        Private ReadOnly m_Speicher As Galnelio.Interface.Elektrik.IPvSpeicher
+        Private ReadOnly m_Zeitschritt_h As Double
+        Private ReadOnly m_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+        Private m_Ergebnis As Data
+
+        Public Sub New(ByVal p_Kombination As Data, ByVal p_Erzeugungslastgang As List(Of Double), ByVal p_Speicher As List(Of Galnelio.Interface.Elektrik.IPvSpeicher), ByVal p_ZeitschritteinheitMinuten As Double, ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data, ByVal p_ZielEigenverbrauch As Double, ByVal p_ZielAutarkie As Double, ByVal p_MultiThread As Boolean, ByVal p_Verluste As Double, ByVal p_hatWr100 As Boolean)
+            m_Kombination = p_Kombination
+            m_Erzeugung = p_Erzeugungslastgang
+            If p_Speicher IsNot Nothing AndAlso p_Speicher.Count > 0 Then m_Speicher = p_Speicher(0)
+            m_Zeitschritt_h = p_ZeitschritteinheitMinuten / 60
+            m_Lastgang = p_Lastgang
+        End Sub
+
+        Public Sub Berechne()
+            m_Ergebnis = Nothing
+            If m_Kombination Is Nothing OrElse m_Erzeugung Is Nothing OrElse m_Lastgang Is Nothing OrElse m_Lastgang.Werte Is Nothing OrElse m_Zeitschritt_h <= 0 Then Return
+
+            Dim pvSpeicher As Galnelio.Artikel.PvSpeicher = TryCast(m_Speicher, Galnelio.Artikel.PvSpeicher)
+            Dim kapazitaet_Wh As Double = 0
+            Dim ladeWirkungsgrad As Double = 1
+            Dim entladeWirkungsgrad As Double = 1
+            If m_Speicher IsNot Nothing Then
+                kapazitaet_Wh = If(m_Speicher.Nutzkapazitaet > 0, m_Speicher.Nutzkapazitaet, m_Speicher.Energiespeicher)
+            End If
+            If pvSpeicher IsNot Nothing Then
+                If pvSpeicher.Ladewirkungsgrad > 0 Then ladeWirkungsgrad = pvSpeicher.Ladewirkungsgrad
+                If pvSpeicher.Entladewirkungsgrad > 0 Then entladeWirkungsgrad = pvSpeicher.Entladewirkungsgrad
+            End If
+
+            Dim ladung_Wh, erzeugung_Wh, verbrauch_Wh, direkt_Wh, entladen_Wh, einspeisung_Wh, bezug_Wh, verlust_Wh As Double
+            Dim schritte As Integer = Math.Min(m_Erzeugung.Count, m_Lastgang.Werte.Length)
+            For i As Integer = 0 To schritte - 1
+                Dim pv As Double = Math.Max(0, m_Erzeugung(i)) * m_Zeitschritt_h
+                Dim last As Double = 0
+                If m_Lastgang.Werte(i) IsNot Nothing Then last = Math.Max(0, m_Lastgang.Werte(i).Value_Watt_Strom) * m_Zeitschritt_h
+                erzeugung_Wh += pv
+                verbrauch_Wh += last
+
+                Dim direkt As Double = Math.Min(pv, last)
+                direkt_Wh += direkt
+
+                Dim ueberschuss As Double = pv - direkt
+                Dim laden As Double = Math.Min(ueberschuss, (kapazitaet_Wh - ladung_Wh) / ladeWirkungsgrad)
+                ladung_Wh += laden * ladeWirkungsgrad
+                verlust_Wh += laden * (1 - ladeWirkungsgrad)
+                einspeisung_Wh += ueberschuss - laden
+
+                Dim bedarf As Double = last - direkt
+                Dim entladen As Double = Math.Min(bedarf, ladung_Wh * entladeWirkungsgrad)
+                ladung_Wh -= entladen / entladeWirkungsgrad
+                verlust_Wh += entladen / entladeWirkungsgrad - entladen
+                entladen_Wh += entladen
+                bezug_Wh += bedarf - entladen
+            Next
+
+            m_Ergebnis = m_Kombination
+            m_Ergebnis.PVSpeicher = pvSpeicher
+            m_Ergebnis.DirektVerbrauch_kWh = direkt_Wh / 1000
+            m_Ergebnis.EingespeistNetz_kWh = einspeisung_Wh / 1000
+            m_Ergebnis.BezogenNetz_kWh = bezug_Wh / 1000
+            m_Ergebnis.SpeicherVerluste_kWh = verlust_Wh / 1000
+            m_Ergebnis.EigenverbrauchsQuote_Absolut = If(erzeugung_Wh > 0, (direkt_Wh + entladen_Wh) / erzeugung_Wh, 0)
+            m_Ergebnis.AutakieGrad_Absolut = If(verbrauch_Wh > 0, (direkt_Wh + entladen_Wh) / verbrauch_Wh, 0)
+            m_Ergebnis.Eigenverbrauchsquote = m_Ergebnis.EigenverbrauchsQuote_Absolut
+            m_Ergebnis.Autarkiequote = m_Ergebnis.AutakieGrad_Absolut
+        End Sub
+
+        ''' <summary>Die gerechnete Kombination (Nothing, wenn Lastgang oder Erzeugung fehlen).</summary>
+        Public Function GetErgebnisEigenverbrauchsQuote(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
+            Return m_Ergebnis
+        End Function
+
+        Public Function GetErgebnisAutakieGrad(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
+            Return m_Ergebnis
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' Abschätzung, wie viele Module die Dachflächen für eine Indikation tragen (modPVscout.43). Die
+    ''' Abschätzung hat hier keine Quelle und würde über ihre Aufrufer hinauswachsen; diese einfachste
+    ''' arbeitende Form gibt jedem Dach die Modulzahl, die es höchstens trägt (die übergebenen
+    ''' Dachinfos), nennt die übergebenen Speicher als gewählt und rechnet die ganze Leistung DC-seitig
+    ''' (DCAnteil 1, ACAnteil 0). Geschrieben aus den Aufrufern.
+    ''' </summary>
+    Public Class AbschaetzungDachFlaeche
+
+        Private ReadOnly m_Speicher As List(Of Galnelio.Interface.Elektrik.IPvSpeicher)
+        Private ReadOnly m_Daecher As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
+        Private ReadOnly m_MitSpeicher As Boolean
+        Private m_Ergebnis As AbschaetzungDachFlaecheErgebnis
+
+        Public Sub New(ByVal p_Speicher As List(Of Galnelio.Interface.Elektrik.IPvSpeicher), ByVal p_Daecher As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo), ByVal p_Lastprofil As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data, ByVal p_Klima1 As Object, ByVal p_Klima2 As Object, ByVal p_Zeitschritt As Integer, ByVal p_Verguetung As Double, ByVal p_Strompreis As Double, ByVal p_Schalter As Boolean, ByVal p_Faktor As Double, ByVal p_MitSpeicher As Boolean)
+            m_Speicher = p_Speicher
+            m_Daecher = p_Daecher
+            m_MitSpeicher = p_MitSpeicher
+        End Sub
+
+        Public Sub berechne()
+            m_Ergebnis = New AbschaetzungDachFlaecheErgebnis
+            m_Ergebnis.ModulVerteilung = m_Daecher
+            m_Ergebnis.GewaehlteAkkus = New List(Of Galnelio.Artikel.PvSpeicher)
+            If m_Speicher IsNot Nothing Then
+                For Each speicher As Galnelio.Interface.Elektrik.IPvSpeicher In m_Speicher
+                    If TypeOf speicher Is Galnelio.Artikel.PvSpeicher Then m_Ergebnis.GewaehlteAkkus.Add(DirectCast(speicher, Galnelio.Artikel.PvSpeicher))
+                Next
+            End If
+            m_Ergebnis.ACAnteil = 0
+            m_Ergebnis.DCAnteil = 1
+        End Sub
+
+        Public Function getErgebnis() As AbschaetzungDachFlaecheErgebnis
+            Return m_Ergebnis
+        End Function
+
+    End Class
+
+End Namespace

@@ -190,15 +190,15 @@ Partial Public Module ModPVscout
 			' voltage and minimum-count limits is taken as the starting choice.
 			If p_gefundenDCOptimierer Is Nothing Then
 				If CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Leistung) <= p_DCFSuche.MaxEingangsleistung_W AndAlso
-				   CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Leerlaufspannung) <= p_DCFSuche.MaxEingangsspannung_V AndAlso
-				   CDbl(p_UebergabeParamerter_DCFSuche.m_Wechselrichter.MaxDCSpannung_V) >= p_DCFSuche.MaxAusgangsspannung_V AndAlso
+				   CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Uoc_V) <= p_DCFSuche.MaxEingangsspannung_V AndAlso
+				   CDbl(p_UebergabeParamerter_DCFSuche.m_Wechselrichter.MaxDCSpannung) >= p_DCFSuche.MaxAusgangsspannung_V AndAlso
 				   p_UebergabeParamerter_DCFSuche.m_MinAnzahlModule >= p_gefundeneMinAnzahlModule Then
 					p_gefundenDCOptimierer = p_DCFSuche
 				End If
 			Else
 				If CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Leistung) <= p_DCFSuche.MaxEingangsleistung_W AndAlso
-				   CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Leerlaufspannung) <= p_DCFSuche.MaxEingangsspannung_V AndAlso
-				   CDbl(p_UebergabeParamerter_DCFSuche.m_Wechselrichter.MaxDCSpannung_V) >= p_DCFSuche.MaxAusgangsspannung_V AndAlso
+				   CDbl(p_UebergabeParamerter_DCFSuche.m_PVModul.Uoc_V) <= p_DCFSuche.MaxEingangsspannung_V AndAlso
+				   CDbl(p_UebergabeParamerter_DCFSuche.m_Wechselrichter.MaxDCSpannung) >= p_DCFSuche.MaxAusgangsspannung_V AndAlso
 				   p_UebergabeParamerter_DCFSuche.m_MinAnzahlModule >= p_gefundeneMinAnzahlModule Then
 
 					' A later fitting candidate replaces the choice if it needs fewer modules for

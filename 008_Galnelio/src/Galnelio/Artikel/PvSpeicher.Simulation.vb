@@ -30,6 +30,19 @@ Namespace Galnelio.Artikel
             Bezeichnung = p_Bezeichnung
         End Sub
 
+        ' Written from its callers (ModPVscout.71, the battery of a combination): how many storage units
+        ' stand in parallel and in series (held, 0 until set), and the capacity in Ah (the capacity in Wh
+        ' over the nominal voltage; 0 without a nominal voltage).
+        Public Property AnzahlParallel As Integer
+        Public Property AnzahlSeriel As Integer
+
+        Public ReadOnly Property AjustGesamtkapazitaetAuf20stunden_Ampere As Double
+            Get
+                If Nennspannung <= 0 Then Return 0
+                Return Kapazitaet / Nennspannung
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -13,6 +13,16 @@ Namespace Galnelio.Auslegung.Anschlussklemme
         Public Property MPPT As Integer
         Public Property PVModul As Object
 
+        ''' <summary>
+        ''' Die Stelle der Klemme in den Eingängen der Verschaltung, ihr MPP-Tracker, unter der die Verkabelung
+        ''' (ModPVscout.55) Lage und Modul der Klemme nachschlägt. Geschrieben aus den Aufrufern.
+        ''' </summary>
+        Public ReadOnly Property ArrayIndex As Integer
+            Get
+                Return MPPT
+            End Get
+        End Property
+
         ''' <summary>Das Modul der Klemme unter dem Namen, unter dem die Auslegungszeile es liest.</summary>
         Public ReadOnly Property Modul As Object
             Get
