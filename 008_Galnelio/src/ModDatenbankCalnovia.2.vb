@@ -160,8 +160,8 @@ Partial Module ModDatenbankCalnovia
     Sub schienenTest()
         For Each item As Schienentyp In getDatabase_CalnoviaSchienentyp()
             If Not item Is Nothing Then
-                Dim tmpwerte As Galnelio.Statik.StatikWerteTabelle = item
-                Dim werte As List(Of StatikWert) = tmpwerte.Werte
+                Dim tmpwerte As Galnelio.Statik.StatikWerteTabelle = item.StatikWerteTabelle
+                Dim werte = tmpwerte.Werte
                 Debug.Print("TEst")
             End If
         Next

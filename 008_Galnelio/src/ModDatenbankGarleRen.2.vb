@@ -32,7 +32,7 @@ Partial Module ModDatenbankGarleRen
             If _blech.GetNonNullV5Bezeichnung = p_Garleren Then
                 If _blech.Artikelnummer = 130608 Then
 
-                    If CType(_blech, BlecheVerblechung).ArtikelTyp = p_ArtDerVerblechung Then
+                    If CType(_blech, BlecheVerblechung).ArtDerVerblechung = p_ArtDerVerblechung Then
 
                         Return _blech
                     End If
