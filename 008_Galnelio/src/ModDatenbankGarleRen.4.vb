@@ -243,12 +243,12 @@ Partial Module ModDatenbankGarleRen
                 result.Zellenmaterial = New Galnelio.Typ.Zellenmaterial()
                 ' Unlike the other fields, this conversion has no Try. A non-integer value throws
                 ' out of the whole list import.
-                result.Zellenmaterial.Anzahl = CInt(Trim(item(12)))
+                result.Zellenmaterial = CType(CInt(Trim(item(12))), Galnelio.Typ.Zellenmaterial)
             End If
 
             If Not String.IsNullOrEmpty(item(13)) Then
                 result.Zellen = New Galnelio.Typ.Zellen()
-                result.Zellen.Anzahl = CInt(Trim(item(13)))
+                result.Zellen = CType(CInt(Trim(item(13))), Galnelio.Typ.Zellen)
             End If
 
             ' Teilstrecken

@@ -91,10 +91,15 @@ Partial Module ModDatenbankGarleRen
         m_DatenbankVerbindungOffen = False
     End Sub
 
-    ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia): the text of a text number in the set
+    ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia, FrmWechselrichter.4): the text of a text number in the set
     ' language, as the program's language module gives it.
-    Private Class localisation
+    Public Class localisation
         Public Shared ReadOnly lokalisierer As New TextQuelle
+
+        ' Written from its callers (FrmWechselrichter.4): the text of a text number, as lokalisierer.Text.
+        Public Shared Function get_I18NString(ByVal p_TextNr As Integer) As String
+            Return lokalisierer.Text(p_TextNr)
+        End Function
 
         Public Class TextQuelle
             Public Function Text(ByVal p_TextNr As Integer) As String

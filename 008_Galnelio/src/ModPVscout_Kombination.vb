@@ -268,3 +268,24 @@ Namespace Galnelio.Auslegung.Kombination
     End Class
 
 End Namespace
+
+Namespace Galnelio.Auslegung.Kombination
+
+    Partial Public Class DataList
+
+        ' Written from its callers (the survey import, PVscout/Module.Main: g_projekt.Auslegung.DatenDachzeichnung
+        ' = ..., then the roof view is shown and the drawing edited): the roof drawing of the design is the
+        ' active roof drawing of the project; set, the drawing becomes (or replaces) a roof of the project.
+        Public Property DatenDachzeichnung As Global.PVscout.Dachzeichnung.DatenDachzeichnung
+            Get
+                Return ModPVscout.getAktiveDachzeichnung()
+            End Get
+            Set(value As Global.PVscout.Dachzeichnung.DatenDachzeichnung)
+                If value Is Nothing OrElse ModPVscout.g_projekt Is Nothing OrElse ModPVscout.g_projekt.Daecherliste Is Nothing Then Return
+                ModPVscout.g_projekt.Daecherliste.aktualisiereDach(value)
+            End Set
+        End Property
+
+    End Class
+
+End Namespace
