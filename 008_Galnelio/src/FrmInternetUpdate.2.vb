@@ -77,7 +77,7 @@ Partial Public Class FrmInternetUpdate
             Exit Sub
         End If
 
-        Me.ResetAnzeige()
+        Me.resetStatus()
         m_Timer.Start()
         bgwVersionsInfo.RunWorkerAsync()
 

@@ -99,15 +99,15 @@ Partial Public Class FrmInternetUpdate
 
 		' Cancellation wins over errors; only a run with neither closes the dialog.
 		If Me.m_Abbruch Then
-			ModMsgBox.MsgBox(CStr(ModSprache.getText("")), MsgBoxStyle.Exclamation)
+			ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText("")), MsgBoxStyle.Exclamation)
 		ElseIf Me.m_FehlerVorhanden Then
 			Select Case Me.m_FehlerNummer
 				' Error number 999 has its own message; every other number gets the generic update
 				' error.
 				Case 999
-					ModMsgBox.MsgBox(CStr(ModSprache.getText(Ressources.Update_NoAnsweronupdatecheck)), MsgBoxStyle.Exclamation)
+					ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText(Ressources.Update_NoAnsweronupdatecheck)), MsgBoxStyle.Exclamation)
 				Case Else
-					ModMsgBox.MsgBox(CStr(ModSprache.getText(Ressources.Allg_UpdateunbekannterFehler)), MsgBoxStyle.Exclamation)
+					ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText(Ressources.Allg_UpdateunbekannterFehler)), MsgBoxStyle.Exclamation)
 			End Select
 		Else
 			Me.DialogResult = DialogResult.Cancel
@@ -250,7 +250,7 @@ Partial Public Class FrmInternetUpdate
 		End With
 
 
-		Return ModWeb.getHTTPScompletteString(id_result, IDS)
+		Return Galnelio.Web.ModWeb.getUrl(id_result, IDS)
 	End Function
 
 

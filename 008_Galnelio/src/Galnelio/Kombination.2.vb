@@ -172,7 +172,7 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
         Dim arrStrecken As KabelStrecke()
 
         If p_mArrVerschaltungen IsNot Nothing Then
-            arrAllKabelStrecken = p_mArrVerschaltungen.Kabel.Strecken.ToArray
+            arrAllKabelStrecken = p_mArrVerschaltungen.Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
 
             For I = 0 To arrAllKabelStrecken.Length - 1
                 mKabelStreckenListe = arrAllKabelStrecken(I)

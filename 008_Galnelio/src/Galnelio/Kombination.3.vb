@@ -49,7 +49,7 @@ Partial Public Class Kombination
             ' the modules in the first string entry. It also uses the short-circuit current at
             ' maximum temperature times the number of string entries, both at 1000 irradiance.
             If Not m_arrVerschaltungen(index).kombiniererMPP Is Nothing And Not m_arrVerschaltungen(index).MppKabel Is Nothing Then
-                Dim freischalter As Artikel.Freischalter = ModPVscout.getDCFreischalterAusDB(CDbl(m_arrVerschaltungen(index).Modul.getUoc_V(Projekt.TemperaturMin, 1000D, False) * m_arrVerschaltungen(index).StringModule(0).Anzahl), CDbl(m_arrVerschaltungen(index).Modul.getIsc_A(Projekt.TemperaturMax, 1000D, False) * m_arrVerschaltungen(index).StringModule.Count), m_arrVerschaltungen(index).WR.Anzahl, False, True)
+                Dim freischalter As Artikel.Freischalter = ModPVscout.getDCFreischalterAusDB(CDbl(m_arrVerschaltungen(index).Modul.getUoc_V(g_projekt.TemperaturMin, 1000D, False) * m_arrVerschaltungen(index).StringModule(0).Anzahl), CDbl(m_arrVerschaltungen(index).Modul.getIsc_A(g_projekt.TemperaturMax, 1000D, False) * m_arrVerschaltungen(index).StringModule.Count), m_arrVerschaltungen(index).WR.Anzahl, False, True)
                 If freischalter IsNot Nothing Then
                     freischalterVorhanden = True
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * m_arrVerschaltungen(index).WR.Anzahl, 1, freischalter.Zubehoer.Artikel, akkumulatoren), True)
@@ -76,8 +76,8 @@ Partial Public Class Kombination
                 addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * m_arrVerschaltungen(index).AcVerbindung.Anzahl, 1, m_arrVerschaltungen(index).AcVerbindung.Buchse, akkumulatoren), True)
             End If
 
-            If m_arrVerschaltungen(index).Strang.StringKabelStrecken IsNot Nothing Then
-                For Each strecke As Global.Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Strang.StringKabelStrecken.Items
+            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr IsNot Nothing Then
+                For Each strecke As Global.Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
                     For Each kabel As Global.PVscout.Artikel.KabelStrecke In strecke.getKabelStreckenListen
                         If kabel.StreckenTyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             ' A connection lead is booked once per string, at its own length.
@@ -111,17 +111,17 @@ Partial Public Class Kombination
             ' the list is read below.
             calcbuchsenundSteckerAlvavel()
 
-            If m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList IsNot Nothing Then
-                For Each buchse As Global.Datentypen.SteckerBuchse In m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items
+            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe IsNot Nothing Then
+                For Each buchse As Global.Datentypen.SteckerBuchse In m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getSteckerBuchseListe()
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Buchse, akkumulatoren), True)
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Stecker, akkumulatoren), True)
                 Next
 
                 ' The extra connectors for this Verschaltung take the socket and plug type of the
                 ' first entry. They are added only when the list has entries.
-                If m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items.Count() > 0 Then
-                    addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, p_AnzahlZusaetzlicherStecker, 1, m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items(0).Buchse, akkumulatoren), True)
-                    addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, p_AnzahlZusaetzlicherStecker, 1, m_arrVerschaltungen(index).Strang.KabelStreckeSteckerList.Items(0).Stecker, akkumulatoren), True)
+                If m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getLength() > 0 Then
+                    addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, p_AnzahlZusaetzlicherStecker, 1, m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getSteckerBuchse(0).Buchse, akkumulatoren), True)
+                    addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, p_AnzahlZusaetzlicherStecker, 1, m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getSteckerBuchse(0).Stecker, akkumulatoren), True)
                 End If
             End If
         Next
@@ -137,8 +137,8 @@ Partial Public Class Kombination
     ''' </summary>
     Private Sub calcbuchsenundSteckerAlvavel()
         For Each aktVerschaltung As Verschaltung In Verschaltungen
-            If aktVerschaltung.Strang.StringKabelStrecken IsNot Nothing Then
-                For Each kabel As Global.Datentypen.KabelStreckeListe In aktVerschaltung.Strang.StringKabelStrecken.Items
+            If aktVerschaltung.Verkabelung IsNot Nothing AndAlso aktVerschaltung.Verkabelung.KabelStreckeListeArr IsNot Nothing Then
+                For Each kabel As Global.Datentypen.KabelStreckeListe In aktVerschaltung.Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
                     'll MPPBuchse
                     Dim buchse1 As Galnelio.Artikel.Verbindung
                     'll MPPStecker
@@ -151,11 +151,11 @@ Partial Public Class Kombination
                     If buchse2 IsNot Nothing AndAlso buchse1 IsNot Nothing Then
                         ' Each cable run needs a plug and a socket at both ends. So 3 runs give a
                         ' count of 6 pairs.
-                        buchse = New Global.Datentypen.SteckerBuchse(buchse1, buchse2, kabel.PolX, kabel.getKabelStreckenListen.GetLength(0) * 2)
-                        If aktVerschaltung.Strang.KabelStreckeSteckerList Is Nothing Then
-                            aktVerschaltung.Strang.KabelStreckeSteckerList = New Global.Datentypen.SteckerBuchseListe
+                        buchse = New Global.Datentypen.SteckerBuchse(buchse1, buchse2, kabel.StartIndex, kabel.getKabelStreckenListen.GetLength(0) * 2)
+                        If aktVerschaltung.Verkabelung.SteckerBuchseListe Is Nothing Then
+                            aktVerschaltung.Verkabelung.SteckerBuchseListe = New Global.Datentypen.SteckerBuchseListe
                         End If
-                        aktVerschaltung.Strang.KabelStreckeSteckerList.add(buchse)
+                        aktVerschaltung.Verkabelung.SteckerBuchseListe.addSteckerBuchsen(buchse)
                     End If
                 Next
             End If

@@ -16,7 +16,7 @@ Partial Public Class Kombination
         For Each verschaltung As Verschaltung In Me.Verschaltungen
             ' Each Verschaltung is counted once, without its occurrence count. A missing module
             ' throws.
-            AnzahlStraenge += CType(verschaltung.getModul, Modul).AnzahlStraenge
+            AnzahlStraenge += verschaltung.berechneAnzahlStraenge()
         Next
         Return AnzahlStraenge
     End Function
@@ -27,8 +27,8 @@ Partial Public Class Kombination
             If Verschaltungen.Count >= 1 Then
                 ' Only the first Verschaltung is consulted. A missing list, an empty list or a
                 ' missing module all give an empty string.
-                If Not Verschaltungen(0).getModul Is Nothing Then
-                    Return CType(Verschaltungen(0).getModul, Modul).Hersteller
+                If Not Verschaltungen(0).PVModul Is Nothing Then
+                    Return Verschaltungen(0).PVModul.Hersteller
                 Else
                     Return String.Empty
                 End If
@@ -44,8 +44,8 @@ Partial Public Class Kombination
     Public Function getPVModulTyp() As String
         If Not Verschaltungen Is Nothing Then
             If Verschaltungen.Count >= 1 Then
-                If Not Verschaltungen(0).getModul Is Nothing Then
-                    Return CType(Verschaltungen(0).getModul, Modul).Typ
+                If Not Verschaltungen(0).PVModul Is Nothing Then
+                    Return Verschaltungen(0).PVModul.Typ
                 Else
                     Return String.Empty
                 End If
@@ -206,7 +206,7 @@ Partial Public Class Kombination
         For VerschaltungIndex As Int32 = 0 To end_index
             ' Each Verschaltung is weighted by how often it occurs: 12 modules occurring 3 times
             ' give 36.
-            AnzahlPVModule += CType(Me.m_arrVerschaltungen(VerschaltungIndex).getModul, Modul).Anzahl * Me.m_arrVerschaltungenWieOft(VerschaltungIndex)
+            AnzahlPVModule += Me.m_arrVerschaltungen(VerschaltungIndex).berechneAnzahlPVModule() * Me.m_arrVerschaltungenWieOft(VerschaltungIndex)
         Next
         Return AnzahlPVModule
     End Function
@@ -239,7 +239,7 @@ Partial Public Class Kombination
     Public Function calcGesamtPVLeistung_W() As Decimal
         Dim PVLeistung As Decimal = 0
         For Each verschaltung As Verschaltung In Me.m_arrVerschaltungen
-            PVLeistung += verschaltung.PVNennLeistung_W
+            PVLeistung += verschaltung.calcGesamtPVLeistung_W()
         Next
         Return PVLeistung
     End Function
@@ -251,9 +251,9 @@ Partial Public Class Kombination
             ' A stored ratio of 60 or less, or of 100 or more, is not used and is recalculated
             ' from irradiation and temperatures.
             If verschaltung.PerformanceRatio_prozent <= 60 OrElse verschaltung.PerformanceRatio_prozent >= 100 Then
-                result += verschaltung.calcPerformanceRatio_prozent(p_arrEinstrahlung, p_arrMittTemperaturen) * verschaltung.PVNennLeistung_W
+                result += verschaltung.calcPerformanceRatio_prozent(p_arrEinstrahlung, p_arrMittTemperaturen) * verschaltung.calcGesamtPVLeistung_W()
             Else
-                result += verschaltung.PerformanceRatio_prozent * verschaltung.PVNennLeistung_W
+                result += verschaltung.PerformanceRatio_prozent * verschaltung.calcGesamtPVLeistung_W()
             End If
         Next
         ' Weighted by DC power: 10000 W at 80 and 5000 W at 86 give (800000 + 430000) / 15000 =

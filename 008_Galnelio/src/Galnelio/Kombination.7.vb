@@ -71,7 +71,7 @@ Namespace Galnelio
             End If
             If Me.Verschaltungen.Count > 0 Then
                 For i As Integer = 0 To Me.Verschaltungen.Count - 1
-                    Me.Verschaltungen(i).KorrigiereAnschlussklemmenMitMPPTausMenge()
+                    Me.Verschaltungen(i).KorregiereAnschlussklemmenMitMPPT()
                 Next
             End If
         End Sub
@@ -88,7 +88,7 @@ Namespace Galnelio
                 For i = 0 To Me.Verschaltungen.Count - 1
                     ' Entry i of m_arrVerschaltungenWieOft is the count for circuit i, so that
                     ' list must have at least as many entries as Verschaltungen.
-                    .addVerschaltung(Me.Verschaltungen(i).ToVerschaltung_Data(p_Neigung, p_Ausrichtung), Me.m_arrVerschaltungenWieOft(i))
+                    .addVerschaltung(Me.Verschaltungen(i).KonvertToVerschaltung(p_Neigung, p_Ausrichtung), Me.m_arrVerschaltungenWieOft(i))
                 Next
             End With
             Return RetKombi

@@ -284,7 +284,7 @@ Partial Public Class Kombination
                     verschaltText = ""
                     For Each verschal In m_arrVerschaltungen
                         ' Each wiring's text is followed by ";", including the last one.
-                        verschaltText &= verschal.DebuggerDisplayText & ";"
+                        verschaltText &= verschal.ToStringAnschlussklemmenUndZuebhoer(True) & ";"
                     Next
                     Return verschaltText
                 Else

@@ -89,7 +89,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
 #Region "Form"
 
-    Public Sub SetzeComboStartJahr(p_InebtriebnahmeJahr As Integer, p_Nutzungsdauer As Integer) Implements Galnelio.Navigation.IControlUserMainFrame.SetzeComboStartJahr
+    Public Sub SetzeComboStartJahr(p_InebtriebnahmeJahr As Integer, p_Nutzungsdauer As Integer)
 
         ' A year of 0 or less leaves the list and its selection untouched.
         If p_InebtriebnahmeJahr > 0 Then
@@ -121,7 +121,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
     End Sub
 
-    Public Sub SetzeComboPersonenidentitaet(ByVal p_bestehtPersonenIdentitaet As Boolean) Implements Galnelio.Navigation.IControlUserMainFrame.SetzeComboPersonenidentitaet
+    Public Sub SetzeComboPersonenidentitaet(ByVal p_bestehtPersonenIdentitaet As Boolean)
 
         ' The list is rebuilt on every call, so repeated calls do not add duplicate entries.
         cboBauherrPersonenidentitaet.Items.Clear()
@@ -147,11 +147,11 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
 
 
-    Public Sub SetzeEigenverbrauchGrpAktiv(p_Enabled As Boolean) Implements Galnelio.Navigation.IControlUserMainFrame.SetzeEigenverbrauchGrpAktiv
+    Public Sub SetzeEigenverbrauchGrpAktiv(p_Enabled As Boolean)
         pnlEinspeisung.Enabled = p_Enabled
     End Sub
 
-    Public Function LeseWerteGrpEigenverbrauch() As Galnelio.Wirtschaftlichkeit.Konverter.Eigenstromnutzung Implements Galnelio.Navigation.IControlUserMainFrame.LeseWerteGrpEigenverbrauch
+    Public Function LeseWerteGrpEigenverbrauch() As Galnelio.Wirtschaftlichkeit.Konverter.Eigenstromnutzung
         Dim tmp = New Galnelio.Wirtschaftlichkeit.Konverter.Eigenstromnutzung
 
         ' The flag is always True here, so both shares below are always taken from their fields.
@@ -188,7 +188,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
     ''' <summary>
     ''' übertrage Werte aus Projekt in die Oberfläche
     ''' </summary>
-    Public Sub SchreibeWerteGrpEigenverbrauch(p_Projekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt) Implements Galnelio.Navigation.IControlUserMainFrame.SchreibeWerteGrpEigenverbrauch
+    Public Sub SchreibeWerteGrpEigenverbrauch(p_Projekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
 
         ' The year list has to be rebuilt before a stored start year can be selected from it.
         SetzeComboStartJahr(p_Projekt.Anlage.InbetriebnahmeJahr, p_Projekt.Anlage.Nutzungsdauer)

@@ -11,7 +11,7 @@ Namespace GUI.Service
         ''' Fills the screen from the project and keeps it as m_Projekt. It may write the derived
         ''' yield, Leistung and plant type back into the project.
         ''' </summary>
-        Public Sub schreibeWerteAufGui(ByVal p_sender As Object, ByRef p_Projekt As Projekt) Implements Galnelio.Navigation.IControlUserMainFrame.schreibeWerteAufGui
+        Public Sub schreibeWerteAufGui(ByVal p_sender As Object, ByRef p_Projekt As Projekt)
             Dim leistung As Double
             Dim index As Integer
             Dim auszahlung As Decimal

@@ -1,0 +1,58 @@
+''' <summary>
+''' Was der Aktualisierungsdialog aufruft und nirgends deklariert ist, aus seinen Aufrufern geschrieben:
+''' Textschlüssel (jeder hält seinen eigenen Namen), die Parameternamen der Anfrage an den
+''' Aktualisierungsserver und die Übersetzung von Textnummern und -schlüsseln.
+''' </summary>
+Partial Public Class FrmInternetUpdate
+
+    ''' <summary>Die Textschlüssel der Meldungen des Dialogs; AllgLeerString ist der leere Text.</summary>
+    Private NotInheritable Class Ressources
+        Public Const Allg_Error As String = "Allg_Error"
+        Public Const AllgErrorNummer As String = "AllgErrorNummer"
+        Public Const Update_NoAnsweronupdatecheck As String = "Update_NoAnsweronupdatecheck"
+        Public Const Allg_UpdateunbekannterFehler As String = "Allg_UpdateunbekannterFehler"
+        Public Const AnzahlVorhanden As String = "AnzahlVorhanden"
+        Public Const AllgLeerString As String = ""
+    End Class
+
+    ' Die Namen der Parameter der Anfrage an den Aktualisierungsserver (je sein eigener Name) und
+    ' die Seiten, die er ausliefert.
+    Private Const id_logInMandantenID As String = "id_logInMandantenID"
+    Private Const id_logInRechnername As String = "id_logInRechnername"
+    Private Const id_webVerzeichnis As String = "id_webVerzeichnis"
+    Private Const id_logInMandantenName As String = "id_logInMandantenName"
+    Private Const id_logInPasswort As String = "id_logInPasswort"
+    Private Const id_logInBenutzername As String = "id_logInBenutzername"
+    Private Const id_logInLizenznummer As String = "id_logInLizenznummer"
+    Private Const id_logInKundennummer As String = "id_logInKundennummer"
+    Private Const id_webDateiname As String = "id_webDateiname"
+    Private Const id_result As String = "id_result"
+    Private Const id_get_programmupdate_releases As String = "id_get_programmupdate_releases"
+    Private Const id_get_programmupdate_setupdatei As String = "id_get_programmupdate_setupdatei"
+
+    ''' <summary>Die Mandantennummer, mit der sich das Programm beim Server meldet; leer, bis eine Lizenz sie setzt.</summary>
+    Private Shared Property MandantenID As String = String.Empty
+
+    ''' <summary>Der Text zu einer Textnummer in der eingestellten Sprache.</summary>
+    Private Shared Function GetTranslate(ByVal p_Nummer As Integer) As String
+        Return Galnelio.Sprache.Sprache.getText(p_Nummer)
+    End Function
+
+    ''' <summary>Der Text zu einem Textschlüssel in der eingestellten Sprache.</summary>
+    Private Shared Function GetTranslate(ByVal p_TextKey As String) As String
+        Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+    End Function
+
+    ''' <summary>Die Bestätigung der Lizenzbedingungen ist nötig, wenn der Dialog ihr Kästchen zeigt.</summary>
+    Private Function IstEulaBestaetigungNoetig() As Boolean
+        Return Me.cbEulaRed.Visible
+    End Function
+
+    ''' <summary>Die Meldungstexte eines Dialogs nach ihrer Nummer.</summary>
+    Private NotInheritable Class Translator
+        Public Shared Function MsgBox(ByVal p_Nummer As Integer, ByVal p_Dialog As String) As String
+            Return Galnelio.Sprache.Sprache.getText(p_Nummer)
+        End Function
+    End Class
+
+End Class
