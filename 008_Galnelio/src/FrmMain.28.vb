@@ -42,8 +42,8 @@ Partial Public Class FrmMain
     ''' </summary>
     Public Sub removeHandlers(ByRef p_receiver As GUI.Service.UserWirtschaftlichkeitsFinanzierung)
         RemoveHandler p_receiver.wirtschaftlichkeitsDatenSpeichern, AddressOf wirtschaftlichkeitsDatenSpeichern
-        RemoveHandler p_receiver.getAnlagengroessenByStueckliste, AddressOf UserPreiskalkulation_getAnlagengroeseByStueckliste
-        RemoveHandler p_receiver.wirtschaftlichkeitsDatenholen_EINSTELLUNGEN, AddressOf wirtschaftlichkeitsDatenHolenFuerEinstellung
+        RemoveHandler p_receiver.getAnlagengroesseByStueckliste, AddressOf UserPreiskalkulation_getAnlagengroeseByStueckliste
+        RemoveHandler p_receiver.wirtschaftlichkeitsDatenHolen, AddressOf wirtschaftlichkeitsDatenHolenFuerEinstellung
     End Sub
 
 

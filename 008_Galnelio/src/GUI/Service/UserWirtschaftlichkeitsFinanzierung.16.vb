@@ -78,7 +78,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 #Region "Eigenverbrauch & Einspeisung"
 
     Private Sub UserWirtschaftlichkeitsFinanzierung_Click(sender As System.Object, e As System.EventArgs)
-        m_Wirtschaftlichkeit.Aktualisieren()
+        Me.AktualisierenInvestitionssumme()
     End Sub
 
     Private Sub btnInvestRefresh_Click(sender As System.Object, e As System.EventArgs)
@@ -194,9 +194,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         SetzeComboStartJahr(p_Projekt.Anlage.InbetriebnahmeJahr, p_Projekt.Anlage.Nutzungsdauer)
 
         If p_Projekt.Eigenstromnutzung.Aktiv = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Ja Then
-            SetEigenverbrauchGroup(True)
+            SetzeEigenverbrauchGrpAktiv(True)
         Else
-            SetEigenverbrauchGroup(False)
+            SetzeEigenverbrauchGrpAktiv(False)
         End If
 
         ' A stored year outside the rebuilt range leaves the list without a selection.

@@ -160,11 +160,11 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         End If
 
         eintrag = New Galnelio.Controls.StatusMonitor.Objekt(nachricht, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
-        setEintragDirekt(eintrag)
+        AddObjekt(eintrag)
     End Sub
 
     Public Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
-        ResetFields()
+        ResetMe()
 
         Me.Cursor = Cursors.WaitCursor
         ' The handler gets schreibeWerteAufGui as a callback to fill the controls; with no

@@ -44,7 +44,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung : Inherits Galnelio.Use
             ' Only the first design combination is evaluated, and the list must not be empty.
             auslegung = CType(ModPVscout.g_projekt.Auslegung.Item(0), Galnelio.Auslegung.Kombination.Data)
 
-            ertrag = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(auslegung, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAnzahlMesswerte()))
+            ertrag = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(auslegung, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
 
             anlagengroeße = CDec(ModPVscout.g_projekt.getDcAnlagengroesse)
 
@@ -93,7 +93,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung : Inherits Galnelio.Use
 
         Dim yesNo As DialogResult
 
-        yesNo = MessageBox.Show(Sprachverwaltung.getText("KREDITE_AUSLEGUNG_GEAENDERT"), Sprachverwaltung.getText("HINWEIS"), MessageBoxButtons.YesNo)
+        yesNo = MessageBox.Show(Galnelio.Sprache.Sprache.getText("KREDITE_AUSLEGUNG_GEAENDERT"), Galnelio.Sprache.Sprache.getText("HINWEIS"), MessageBoxButtons.YesNo)
 
         If yesNo = Windows.Forms.DialogResult.Yes Then
 

@@ -46,7 +46,7 @@ Namespace GUI.Service
                             ' annual kWh, e.g. 950 kWh/kW * 5000 W / 1000 = 4750 kWh for 5 kW. An
                             ' empty list throws here and is caught below.
                             summeErtrag += Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW _
-                                   (p_Projekt.Kombinationen(0), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), IsVollstrom) * p_Projekt.Kombinationen(0).getWattLeistungTotal(False) / 1000
+                                   (p_Projekt.Kombinationen(0), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()) * p_Projekt.Kombinationen(0).getWattLeistungTotal(False) / 1000
                             summeLeistung += p_Projekt.Kombinationen(0).getWattLeistungTotal(False) / 1000
                         End If 'Kombinationen not nothing
 
@@ -84,12 +84,12 @@ Namespace GUI.Service
 
                 ElseIf p_Projekt.Wirtschaftlichkeit.Anlage.Leistung = 0D AndAlso ModPVscout.getDaecher() IsNot Nothing AndAlso ModPVscout.getDaecher().Count > 0 Then
                     For Each dach As Galnelio.Dachzeichnung.Data.Dachzeichnung In ModPVscout.getDaecher()
-                        If dach.PV_Anlage_Kombiniert IsNot Nothing Then
+                        If TypeOf dach.PVModul Is Galnelio.Artikel.PVModul Then
                             ' Skips roofs with zero modules or zero module power. The sum is in
                             ' kW, e.g. 20 * 300 W / 1000 = 6 kW. This fallback fills the text box
                             ' only and is not written back to the project.
-                            If CDec(dach.AnzahlModule) * dach.PV_Anlage_Kombiniert.Modul.Daten.Leistung * 1000D <> 0D Then
-                                leistung += CDbl(CDec(dach.AnzahlModule) * dach.PV_Anlage_Kombiniert.Modul.Daten.Leistung / 1000D)
+                            If CDec(dach.getAnzahlModule()) * CType(dach.PVModul, Galnelio.Artikel.PVModul).Pmpp_W * 1000D <> 0D Then
+                                leistung += CDbl(CDec(dach.getAnzahlModule()) * CType(dach.PVModul, Galnelio.Artikel.PVModul).Pmpp_W / 1000D)
                             End If
                         End If
                     Next

@@ -36,7 +36,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             ix = m_AnzahlKredite
         Else
             ' DirectCast throws InvalidCastException when KapitalEinsatz is not a Finanzierung.
-            kredit = DirectCast(m_Projekt.Kapitalfluss.KapitalEinsatz, Finanzierung).KreditListe(p_creditId)
+            kredit = m_Projekt.Wirtschaftlichkeit.Finanzierung.KreditListe(p_creditId)
             ix = p_creditId
         End If
 

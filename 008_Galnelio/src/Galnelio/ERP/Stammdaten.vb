@@ -211,9 +211,9 @@ Module Stammdaten
       Return Artikelgruppe.ARTIKELGRUPPE_PVMODUL
     ElseIf TypeOf p_Artikel Is Galnelio.Artikel.PvSpeicher Then
       Return Artikelgruppe.ARTIKELGRUPPE_AKKU
-    ElseIf TypeOf p_Artikel Is Galnelio.Artikel.Schiene Then
+    ElseIf TypeOf p_Artikel Is Global.PVscout.Artikel.Schiene Then
       Return Artikelgruppe.ARTIKELGRUPPE_SCHIENE
-    ElseIf TypeOf p_Artikel Is Galnelio.Artikel.Schraube Then
+    ElseIf TypeOf p_Artikel Is Global.PVscout.Artikel.Schraube Then
       Return Artikelgruppe.ARTIKELGRUPPE_SCHRAUBE
     ElseIf TypeOf p_Artikel Is Galnelio.Artikel.Verbindung Then
       Return Artikelgruppe.ARTIKELGRUPPE_VERBINDUNG

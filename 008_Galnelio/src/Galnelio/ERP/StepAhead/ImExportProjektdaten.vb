@@ -204,7 +204,7 @@ Module ImExportProjektdaten
                     ' The rated power of a roof in watts is the module's Pmpp times the module
                     ' count. For example, 20 modules at 250 W give 5000. The count is taken from
                     ' the string stored just above.
-                    DHInfo.Nennleistung = CDec(CDbl(getPVModulAusDB(Dach.PVModul.Artikelnummer).Pmpp_W) * CDbl(DHInfo.AnzahlPVModule))
+                    DHInfo.Nennleistung = CDec(CDbl(getPVModulAusDB(CType(Dach.PVModul, Galnelio.Interface.Artikel.IArtikel).Artikelnummer).Pmpp_W) * CDbl(DHInfo.AnzahlPVModule))
 
                     DHInfo.Dachflaeche = New Dachflaeche
                     DHInfo.Dachflaeche.Value = Dach.getFlacheDach_qm()

@@ -161,7 +161,7 @@ Namespace Galnelio.ERP.Vellemex
 
                         ' Rated power in watts is the module's Pmpp times the module count. For
                         ' example, 400 W × 20 modules = 8000 W.
-                        spzeichnung.Nennleistung = Convert.ToDouble(getPVModulAusDB(daecher_liste.Item(i).PVModul.Artikelnummer).Pmpp_W) * CDbl(spzeichnung.AnzahlPVModule)
+                        spzeichnung.Nennleistung = Convert.ToDouble(getPVModulAusDB(CType(daecher_liste.Item(i).PVModul, Galnelio.Interface.Artikel.IArtikel).Artikelnummer).Pmpp_W) * CDbl(spzeichnung.AnzahlPVModule)
 
                         spzeichnung.Dachflaeche = New Dachflaeche
                         spzeichnung.Dachflaeche.Value = daecher_liste.Item(i).getFlacheDach_qm
