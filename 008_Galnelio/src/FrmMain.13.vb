@@ -97,7 +97,7 @@ Partial Public Class FrmMain
             Me.userFrame1.init()
             Me.userFrame1.refreshLayout()
 
-            Me.userStatus1.setStatusText("", False)
+            Me.setStatusBarText("", False)
 
             Me.panelContent.BackgroundImage = Res.getThemeBackground()
 
@@ -106,7 +106,7 @@ Partial Public Class FrmMain
             ' order changes the layout.
             Me.menuStrip1.BringToFront()
             Me.toolStripMain.BringToFront()
-            Me.userBTop1.BringToFront()
+            Me.subNavUserWizard.BringToFront()
 
             Me.initLayout()
             Me.setTabStop()
@@ -114,7 +114,7 @@ Partial Public Class FrmMain
 
             ' AddHandler adds another subscription on every call, so calling prepareGrafics twice
             ' runs WizardNext_Click twice per click.
-            AddHandler Me.userBTop1.WizardNextClick, AddressOf Me.WizardNext_Click
+            AddHandler Me.subNavUserWizard.WizardClicked, AddressOf Me.WizardNext_Click
 
         End Sub
 
@@ -161,7 +161,7 @@ Partial Public Class FrmMain
 
             ' The banner was just brought to front, so userBTop1 is raised again to stay ahead of
             ' it.
-            Me.userBTop1.BringToFront()
+            Me.subNavUserWizard.BringToFront()
 
             addHandlers(Me.userBanner)
 

@@ -54,7 +54,7 @@ Partial Public Class FrmMain : Inherits Form
 
         Dim retVal As Boolean
 
-        Dim testFilename As String = System.IO.Path.Combine(GetPfadStammdaten(), p_Filename)
+        Dim testFilename As String = System.IO.Path.Combine(getPfadDatabase(), p_Filename)
 
         Try
             ' A missing file gives False without testing the folder. After an exception retVal
@@ -62,7 +62,7 @@ Partial Public Class FrmMain : Inherits Form
             If File.Exists(testFilename) = False Then
                 retVal = False
             Else
-                retVal = Me.canWrite2(GetPfadStammdaten(), p_Rand)
+                retVal = Me.canWrite2(getPfadDatabase(), p_Rand)
             End If
         Catch ex As Exception
             send_Errormail("Fehler in CheckWriteaccess (" & ex.Message & ")" & ex.ToString())
@@ -190,7 +190,7 @@ Partial Public Class FrmMain : Inherits Form
 
         If Me.m_wizardTable(Me.m_wizardIndex).Length > 0 Then
             If m_wizardTable(m_wizardIndex)(1) = "UserStoerobjekt" Then
-                If DirectCast(CType(m_userFrame.ActiveControl, UserMainFrame).userDachZeichnung1?.Dachzeichnung?.Elemente, RoofElemente)?.ListePVModule?.Count > 0 Then
+                If DirectCast(CType(m_userFrame.ActiveControl, UserMainFrame).userDachZeichnung1?.Dachzeichnung?.RoofElemente, RoofElemente)?.ListePVModule?.Count > 0 Then
                     ' If the roof drawing already has PV modules, the steps in between are skipped
                     ' and the row five places ahead is shown. That row must exist in the table.
                     Me.ShowUserCtrl(m_wizardTable(m_wizardIndex + 5)(1), False)

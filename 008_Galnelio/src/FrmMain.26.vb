@@ -18,7 +18,7 @@ Partial Public Class FrmMain
         End If
 
         'Cursor auf Datenbank Ansicht schalten 
-        Me.btNaviProjektwahl.PerformLeftClick()
+        Me.btNaviProjektwahl.PerformClick()
         Me.wechsleZuButtonProjectRadSteuernachVorlage()
 
         createNewProject(Me.PVNaviPnlMainControl, Me.USNaProjekt)

@@ -213,12 +213,12 @@ Partial Public Class FrmMain
         End If
         ' subNavUserQuicktip must already have been created by a toggle. hideit still runs after
         ' the control leaves the panel.
-        subNavUserQuicktip.hideit(sender, e)
+        subNavUserQuicktip.Hide(sender, e)
     End Sub
 
     Sub showQuicktip(sender As Object, e As EventArgs, p_resxName As String) Handles QuickTipEventHandlingObj.ShowQuicktip
         ' The control is not added to the panel here. It must have been created by a toggle first.
-        subNavUserQuicktip.showQuicktip(sender, e, p_resxName)
+        subNavUserQuicktip.Show(sender, e, p_resxName)
     End Sub
 
     ''' <summary>

@@ -121,7 +121,7 @@ Partial Public Class FrmMain
     Private Sub UserDachZeichnungStrangverschlatung_eventDachmodusChanged(ByVal sender As Object, ByVal p_dachmodus As Galnelio.Dachzeichnung.enumDachModus)
         ' The menu may not exist yet, so a mode change arriving before it does is dropped.
         If Me.navUserMainFrameUserContainer.menuUserStrangverschaltung IsNot Nothing Then
-            Me.navUserMainFrameUserContainer.menuUserStrangverschaltung.setDachmodus(p_dachmodus)
+            Me.navUserMainFrameUserContainer.menuUserStrangverschaltung.setzteSichtbarkeitAnsicht(p_dachmodus)
         End If
     End Sub
 

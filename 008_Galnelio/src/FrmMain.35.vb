@@ -17,7 +17,7 @@ Partial Public Class FrmMain
         ' index; an empty Tag converts to 0.
         For Each miTemp In miDachauswahl.DropDownItems
             index = CInt(miTemp.Tag)
-            If (PVScout.Projekt.aktOrientierung) <> index Then
+            If (Me.aktOrientierung) <> index Then
                 ' CheckOnClick always ends False, so a click never toggles the tick; the tick only
                 ' follows aktOrientierung when the menu opens.
                 miTemp.CheckOnClick = True

@@ -8,10 +8,6 @@ Partial Public Class FrmMain
 
     Public Event eventPVModuleExportStart(ByVal sender As Object, ByVal e As EventArgs)
 
-    Private Sub startQuavitecExport(ByVal e As EventArgs)
-        RaiseEvent eventPVModuleExportStart(Me, e)
-    End Sub
-
 #End Region
 
     Private Sub FrmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -44,22 +40,6 @@ Partial Public Class FrmMain
 
 #End Region
 
-    Public Function NeuesProjektAnlegenAufFrmMain()
-
-        Dim c As New FrmNeuesProjekt
-
-        ' prevent neue Pauswand in offiziellen Zeichenfenster 
-        If (Me.uiDachzeichnung.isGedreht) Then
-            Me.uiDachzeichnung.resetDrehung()
-        End If
-
-
-
-        ' ShowDialog blocks until the new-project dialog closes, and its result is not checked
-        ' here.
-        c.ShowDialog()
-
-    End Function
 
 #Region "Export eines Wirtschaftlich ladungsfaehigen Wechselrichters"
 

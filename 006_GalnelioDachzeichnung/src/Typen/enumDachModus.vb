@@ -8,4 +8,5 @@ Public Enum enumDachModus
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
     GRUNDFLAECHE
+    none
 End Enum

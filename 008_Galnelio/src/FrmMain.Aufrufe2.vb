@@ -1,0 +1,162 @@
+''' <summary>
+''' Mehr von dem, was die Teile des Hauptfensters aufrufen (siehe FrmMain.Aufrufe.vb), und was sie an
+''' den Klassen der Masken, die das Fenster zeigt, aufrufen: aus den Aufrufern geschrieben.
+''' </summary>
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>Die Fassung des Programms (Titelleiste).</summary>
+    Private NotInheritable Class BuildManager
+        Public Shared Function GetVersion() As String
+            Return System.Windows.Forms.Application.ProductVersion
+        End Function
+    End Class
+
+    ''' <summary>Eine Anzeige des Projektverlaufs (die zuletzt geöffneten Projekte), wie reloadProjekverlauf ihn ablegt.</summary>
+    Friend Class Projektverlaufanzeige
+        Public ReadOnly Property Eintraege As New List(Of Galnelio.Projektverlauf)
+        ''' <summary>Liest den abgelegten Verlauf neu.</summary>
+        Public Sub ladeProjektverlauf(ByVal p_Personalisiert As Boolean)
+            Dim pv As Galnelio.ProjektverlaufListe = Nothing
+            Galnelio.Helper.XML.Serialisation(Of Galnelio.ProjektverlaufListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, Galnelio.Helper.XML.enumSerialisationType.binary, False)
+            Me.Eintraege.Clear()
+            If pv IsNot Nothing Then Me.Eintraege.AddRange(pv.List)
+        End Sub
+    End Class
+    Friend ReadOnly Property ProjektverlaufStartseite As New Projektverlaufanzeige
+    Friend ReadOnly Property ProjektverlaufMenue As New Projektverlaufanzeige
+
+End Class
+
+Namespace Galnelio.Controls.Navigation
+
+    Partial Public Class UserMainFrame
+        ''' <summary>Die Einstellung des Rahmens (= frameEinstellung).</summary>
+        Public Property Einstellung As FirmenEinstellungen.UserFrameEinstellung
+            Get
+                Return Me.frameEinstellung
+            End Get
+            Set(ByVal value As FirmenEinstellungen.UserFrameEinstellung)
+                Me.frameEinstellung = value
+            End Set
+        End Property
+        ''' <summary>Verteilt die Masken des Rahmens (= initUserControls).</summary>
+        Public Sub init()
+            Me.initUserControls()
+        End Sub
+        ''' <summary>Zeichnet Kopf und Rand neu (= zeichneHeaderAndBorder).</summary>
+        Public Sub refreshLayout()
+            Me.zeichneHeaderAndBorder()
+        End Sub
+        ''' <summary>Die Maske, die der Rahmen gerade zeigt.</summary>
+        Public ReadOnly Property ActiveControl As Control
+            Get
+                Return TryCast(Me.SelectedElement, Control)
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class RegisterkartenScrollable
+        ''' <summary>Der Titel der Registerkarte p_Index.</summary>
+        Public Function GetTitelVonRegisterkarteErste(ByVal p_Index As Integer) As String
+            Return Me.GetTitelAllerRegisterkarte()(p_Index)
+        End Function
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Controls
+    Partial Public Class PVObjektPosition
+        ''' <summary>Die Dokumentation der Sitzung, zu der die Position gehört (gehalten).</summary>
+        Public Property Doku As Object
+    End Class
+End Namespace
+
+Namespace GUI.PVGenerator
+    Partial Public Class UserMenuDachzeichnung
+        ''' <summary>Ob die Verschattungswerkzeuge (IShady) frei sind: es gibt verschattende Objekte (gehalten).</summary>
+        Public Property IShadyEnabled As Boolean
+        ''' <summary>Schaltet das Menü der Dachzeichnung frei und zeigt es (oder nicht).</summary>
+        Public Sub UserDachzeichnungMenuBereich(ByVal p_Aktiv As Boolean, ByVal p_Sichtbar As Boolean)
+            Me.Enabled = p_Aktiv
+            Me.Visible = p_Sichtbar
+        End Sub
+    End Class
+End Namespace
+
+Namespace GUI.Warenkorb
+    Partial Public Class UserStueckliste
+        ''' <summary>Die Stückliste stößt den ERP-Export an.</summary>
+        Public Event StartERPExport As EventHandler
+    End Class
+    Partial Public Class UserManuelleBearbeitung
+        ''' <summary>Die manuelle Bearbeitung schließt die ERP-Bestellung ab.</summary>
+        Public Event StartERPExport As EventHandler
+    End Class
+End Namespace
+
+Namespace LANDANEX
+    Partial Public Class FrmAbout
+        ''' <summary>Das Info-Fenster mit Titel (leer: der des Designers) und dem Symbol des Hauptfensters.</summary>
+        Public Sub New(ByVal p_Titel As String, ByVal p_Icon As System.Drawing.Icon)
+            Me.New()
+            If Not String.IsNullOrEmpty(p_Titel) Then Me.Text = p_Titel
+            If p_Icon IsNot Nothing Then Me.Icon = p_Icon
+        End Sub
+    End Class
+End Namespace
+
+Partial Public Class UserAuswahlModul
+    ''' <summary>Der Bereich der Dachbelegung, in dem die Modulauswahl arbeitet (gehalten).</summary>
+    Public Property DomainModus As FrmMain.MotorDomains
+    Public Sub setDomainModus(ByVal p_Modus As FrmMain.MotorDomains)
+        Me.DomainModus = p_Modus
+    End Sub
+End Class
+
+Partial Public Class UserModulfeld
+    ''' <summary>Der Bereich der Dachbelegung, in dem das Modulfeld arbeitet (gehalten).</summary>
+    Public Property DomainModus As FrmMain.MotorDomains
+    Public Sub setDomainModus(ByVal p_Modus As FrmMain.MotorDomains)
+        Me.DomainModus = p_Modus
+    End Sub
+End Class
+
+Partial Public Class FrmStoerobjekt
+    ''' <summary>Das Störobjekt, dessen Eigenschaften der Dialog zeigt.</summary>
+    Public ReadOnly Property Dachobjekt As Galnelio.Dachzeichnung.Controls.Dachobjekt
+    ''' <summary>Der Dialog für das Störobjekt p_Dachobjekt auf dem Hauptdach mit diesen Werten.</summary>
+    Public Sub New(ByVal p_parent As System.Windows.Forms.Form, ByVal p_HauptdachFirsthoehe_m As Decimal, ByVal p_HauptdachBreite_m As Decimal, ByVal p_HauptdachTiefe_m As Decimal, ByVal p_HauptdachNeigung_grad As Decimal, ByVal p_Dachobjekt As Galnelio.Dachzeichnung.Controls.Dachobjekt)
+        Me.New(p_parent, p_HauptdachFirsthoehe_m, p_HauptdachBreite_m, p_HauptdachTiefe_m, p_HauptdachNeigung_grad)
+        Me._Dachobjekt = p_Dachobjekt
+    End Sub
+End Class
+
+Partial Public Class Projekt
+    ''' <summary>Die Segmentgruppen des Projekts (gehalten; leer, bis eine Berechnung sie anlegt).</summary>
+    Public ReadOnly Property listeSegmentgruppen As New List(Of Object)
+End Class
+
+''' <summary>Ob eine Seite des Hauptfensters den Projektnamen in der Navigationszeile zeigt: jede.</summary>
+Public Module IControlUserMainFrameAufrufe
+    <System.Runtime.CompilerServices.Extension>
+    Public Function zeigeProjektNamen(ByVal p_Seite As Galnelio.Navigation.IControlUserMainFrame) As Boolean
+        Return True
+    End Function
+End Module
+
+Namespace My.Resources
+    Partial Friend Module Resources
+        ''' <summary>Textschlüssel der Sperre der Bemaßung (halten ihren eigenen Namen, wo die Ressource fehlt).</summary>
+        Friend ReadOnly Property PVBemaßung_Lock_User_Lock_start_Condition() As String
+            Get
+                Return If(ResourceManager.GetString("PVBemaßung_Lock_User_Lock_start_Condition", resourceCulture), "PVBemaßung_Lock_User_Lock_start_Condition")
+            End Get
+        End Property
+        Friend ReadOnly Property PVBemaßung_Lock_Messagebox_Titel() As String
+            Get
+                Return If(ResourceManager.GetString("PVBemaßung_Lock_Messagebox_Titel", resourceCulture), "PVBemaßung_Lock_Messagebox_Titel")
+            End Get
+        End Property
+    End Module
+End Namespace
