@@ -55,4 +55,14 @@ Partial Public Class FrmInternetUpdate
         End Function
     End Class
 
+    ''' <summary>Die Fassung des laufenden Programms, gegen die der Dialog die des Servers prüft (ModPVscout.24 setzt sie).</summary>
+    Public Property AktuelleProgrammVersion As String = String.Empty
+
+    ''' <summary>Ob der Dialog eine Aktualisierung durchgeführt hat: Programm, Datenbanken oder Standorte wurden heruntergeladen.</summary>
+    Public ReadOnly Property UpdateDurchgefuehrt As Boolean
+        Get
+            Return Me.WurdenUpdatesHerrunterGeladen()
+        End Get
+    End Property
+
 End Class

@@ -256,7 +256,7 @@ Partial Public Class FrmMain
         r_RoofModus = roofelemente.DachModus
 
         'Es gibt ein Roofelement
-        If Not r_RoofModus = Dachzeichnung.enumDachModus.none Then
+        If Not r_RoofModus = Galnelio.Dachzeichnung.enumDachModus.none Then
 
             'Das MenuPanel für die Dachzeichnung, auf Normal stellen
             Me.menuUserMainFrame.UserDachzeichnungMenuBereich(True, True)

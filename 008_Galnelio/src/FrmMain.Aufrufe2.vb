@@ -12,6 +12,137 @@ Partial Public Class FrmMain
         End Function
     End Class
 
+    ' Was die Module und Masken außerhalb des Hauptfensters an ihm aufrufen (ModPVscout.15/17/18/24/35/58/70,
+    ' UserAuswahlModul.2, UserGeneratorDaten.7, Galnelio/Generator/UserGeneratorDaten), aus den Aufrufern.
+
+    ''' <summary>Der Eigenschaftenbereich, in dem die Positionseingabe (Main_Fenster) steht.</summary>
+    Friend WithEvents pnlEigenschaften As New Galnelio.Controls.Panel
+
+    ''' <summary>Die Positionseingabe nimmt die Breite des Eigenschaftenbereichs.</summary>
+    Friend Sub pnlEigenschaften_Resize(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.Main_Fenster IsNot Nothing Then Me.Main_Fenster.Width = Me.pnlEigenschaften.ClientSize.Width
+    End Sub
+
+    ''' <summary>Ordnet den Eigenschaftenbereich neu an.</summary>
+    Friend Sub EigenschaftenAnordnen()
+        Me.pnlEigenschaften.PerformLayout()
+    End Sub
+
+    ''' <summary>Die Werte der Dachzeichnung, die die Positionseingabe übernimmt (Raster in mm; 0 bis es gesetzt wird).</summary>
+    Friend Class Dachzeichnungswerte
+        Public Property Raster_mm As Decimal
+    End Class
+    Friend ReadOnly Property Dachzeichnung As New Dachzeichnungswerte
+
+    ''' <summary>Die Dachzeichnungen des Inhaltsbereichs.</summary>
+    Friend Class Dachzeichnungsliste
+        Private ReadOnly m_Fenster As FrmMain
+        Public Sub New(ByVal p_Fenster As FrmMain)
+            m_Fenster = p_Fenster
+        End Sub
+        ''' <summary>Die zuletzt gezeigte Dachzeichnung (die des Inhaltsbereichs).</summary>
+        Public Function getLetztesDachelement() As Object
+            Return m_Fenster.navUserMainFrameUserContainer.getActiveUserDachZeichnung()
+        End Function
+    End Class
+    Friend Function getDachzeichnungsliste() As Dachzeichnungsliste
+        Return New Dachzeichnungsliste(Me)
+    End Function
+
+    ''' <summary>Die Dächer des geöffneten Projekts, die das Fenster zeigt (gehalten).</summary>
+    Friend Property ProjektDaecher As Object
+    Friend Sub setzeProjekt(ByVal p_Daecher As Object)
+        Me.ProjektDaecher = p_Daecher
+    End Sub
+
+    ''' <summary>Meldet, dass sich Werte des Projekts geändert haben: die Statusleiste folgt.</summary>
+    Friend Sub DoPropertyChanged()
+        Me.aktualisiereStatusleiste()
+    End Sub
+
+    ''' <summary>Die Projektverwaltung des Fensters: das geöffnete Projekt.</summary>
+    Friend Class Projektverwaltungszugang
+        Public ReadOnly Property AktuellesProjekt As Object
+            Get
+                If ModPVscout.aktuellesProjekt Is Nothing Then Return Nothing
+                Return ModPVscout.aktuellesProjekt.Projektdaten
+            End Get
+        End Property
+    End Class
+    Friend ReadOnly Property Projektverwaltung As New Projektverwaltungszugang
+
+    ''' <summary>Das Statusfeld, das Projekt und Dächer bei mehreren Dächern nennt.</summary>
+    Friend WithEvents lblStatusLabel_SoloDaecher As New Galnelio.Controls.ToolStripStatusLabel
+
+    ''' <summary>Die Werkzeuge der Dachzeichnung.</summary>
+    Friend WithEvents DachWerkzeuge As New Galnelio.Controls.ToolStrip
+    Friend Sub aktualisiereDachWerkzeuge()
+        Me.DachWerkzeuge.Refresh()
+    End Sub
+
+    ''' <summary>Die Auswahl der Dachzeichnungen: die gerade gezeigte.</summary>
+    Friend Class Dachauswahl
+        Private ReadOnly m_Fenster As FrmMain
+        Public Sub New(ByVal p_Fenster As FrmMain)
+            m_Fenster = p_Fenster
+        End Sub
+        Public ReadOnly Property SelectedItem As Object
+            Get
+                Return m_Fenster.navUserMainFrameUserContainer.getActiveUserDachZeichnung()
+            End Get
+        End Property
+    End Class
+    Friend ReadOnly Property UserAuswahlModultyp As Dachauswahl
+        Get
+            Return New Dachauswahl(Me)
+        End Get
+    End Property
+
+    ''' <summary>Die Statusleiste des Fensters: Texte und Meldungen.</summary>
+    Friend Class Statusleistenzugang
+        Private ReadOnly m_Fenster As FrmMain
+        Public Sub New(ByVal p_Fenster As FrmMain)
+            m_Fenster = p_Fenster
+        End Sub
+        ''' <summary>Setzt die Felder Projekt, Dach und Meldung (ein leerer Text lässt sein Feld stehen).</summary>
+        Public Sub SetzeStatus(ByVal p_Projekt As String, ByVal p_Dach As String, ByVal p_Meldung As String)
+            If Not String.IsNullOrEmpty(p_Projekt) Then m_Fenster.LblStatus_Projekt.Text = p_Projekt
+            If Not String.IsNullOrEmpty(p_Dach) Then m_Fenster.LblStatus_PVGenerator.Text = p_Dach
+            If Not String.IsNullOrEmpty(p_Meldung) Then m_Fenster.LblStatus_Meldung.Text = p_Meldung
+        End Sub
+        Public Sub ShowMessage(ByVal p_Meldung As String)
+            m_Fenster.LblStatus_Meldung.Text = p_Meldung
+        End Sub
+    End Class
+    Friend ReadOnly Property Statusleiste As Statusleistenzugang
+        Get
+            Return New Statusleistenzugang(Me)
+        End Get
+    End Property
+
+    ''' <summary>Zeigt das Datenblatt eines PV-Moduls (seine Werte im Statusfeld; ohne Modul nichts).</summary>
+    Friend Sub zeigePVModulDatenblatt(ByVal sender As Object, ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        If p_PVModul Is Nothing Then Return
+        Me.LblStatus_Meldung.Text = p_PVModul.Hersteller & " " & p_PVModul.Typ
+    End Sub
+
+    ''' <summary>Die Druckeinträge folgen dem Stand des Projekts (das Menü wird neu gesetzt).</summary>
+    Friend Sub DruckVisibleAktualisieren()
+        Me.aktualisiereMenue()
+    End Sub
+    ''' <summary>Die Druckansicht wird neu aufgebaut: das Fenster zeichnet neu.</summary>
+    Friend Sub PrintRenew()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>Ob die Dokumentnummer des geöffneten Projekts angezeigt wird: ja, wenn eins geöffnet ist.</summary>
+    Friend ReadOnly Property DoknummerDesAktuellenProjektesAnzeigen As Boolean
+        Get
+            Return ModPVscout.aktuellesProjekt IsNot Nothing
+        End Get
+    End Property
+
+
     ''' <summary>Eine Anzeige des Projektverlaufs (die zuletzt geöffneten Projekte), wie reloadProjekverlauf ihn ablegt.</summary>
     Friend Class Projektverlaufanzeige
         Public ReadOnly Property Eintraege As New List(Of Galnelio.Projektverlauf)
@@ -47,6 +178,15 @@ Namespace Galnelio.Controls.Navigation
         ''' <summary>Zeichnet Kopf und Rand neu (= zeichneHeaderAndBorder).</summary>
         Public Sub refreshLayout()
             Me.zeichneHeaderAndBorder()
+        End Sub
+        ''' <summary>Die Hinweiszeile am Fuß des Rahmens (z. B. wie viele Einträge gewählt sind).</summary>
+        Private m_HinweisLabel As System.Windows.Forms.Label
+        Public Sub setMainFrameHelperLabel(ByVal p_Text As String)
+            If m_HinweisLabel Is Nothing Then
+                m_HinweisLabel = New System.Windows.Forms.Label() With {.Dock = DockStyle.Bottom, .Height = 20}
+                Me.Controls.Add(m_HinweisLabel)
+            End If
+            m_HinweisLabel.Text = p_Text
         End Sub
         ''' <summary>Die Maske, die der Rahmen gerade zeigt.</summary>
         Public ReadOnly Property ActiveControl As Control
