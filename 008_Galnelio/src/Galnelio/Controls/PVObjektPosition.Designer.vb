@@ -8,6 +8,7 @@ Partial Class PVObjektPosition
     Friend WithEvents labY As TextBoxDescValueUnitLanguage
     Friend WithEvents buAktualisieren As ButtonNavLanguage
     Friend WithEvents buHinzufuegen As ButtonNavLanguage
+    Friend WithEvents buLoeschen As ButtonNavLanguage
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
@@ -20,6 +21,7 @@ Partial Class PVObjektPosition
         Me.labY = New TextBoxDescValueUnitLanguage
         Me.buAktualisieren = New ButtonNavLanguage
         Me.buHinzufuegen = New ButtonNavLanguage
+        Me.buLoeschen = New ButtonNavLanguage
         Me.SuspendLayout()
         '
         'labTitle
@@ -111,11 +113,20 @@ Partial Class PVObjektPosition
         Me.buHinzufuegen.TextKey = ""
         Me.buHinzufuegen.ToolTipTextNummer = Nothing
         '
+        'buLoeschen (the delete button the roof drawing's events enable; placed under the others)
+        '
+        Me.buLoeschen.Location = New System.Drawing.Point(13, 106)
+        Me.buLoeschen.Name = "buLoeschen"
+        Me.buLoeschen.Size = New System.Drawing.Size(80, 23)
+        Me.buLoeschen.TabIndex = 5
+        Me.buLoeschen.TextKey = "buLoeschen"
+        '
         'PVObjektPosition
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.Transparent
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.Controls.Add(Me.buLoeschen)
         Me.Controls.Add(Me.buHinzufuegen)
         Me.Controls.Add(Me.buAktualisieren)
         Me.Controls.Add(Me.labY)
