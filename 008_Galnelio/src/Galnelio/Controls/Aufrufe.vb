@@ -35,7 +35,33 @@ Namespace Galnelio.Controls
         End Property
     End Class
 
+    Partial Public Class ListView
+        ''' <summary>Die Sortierrichtung der Liste (Sorting der Windows-Liste).</summary>
+        Public Property SortDir As Global.SortDirection
+            Get
+                Return If(Me.Sorting = System.Windows.Forms.SortOrder.Descending, Global.SortDirection.Descending, Global.SortDirection.Ascending)
+            End Get
+            Set(ByVal value As Global.SortDirection)
+                Me.Sorting = If(value = Global.SortDirection.Descending, System.Windows.Forms.SortOrder.Descending, System.Windows.Forms.SortOrder.Ascending)
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class TextBoxDescValueUnitLanguage
+        ''' <summary>Nimmt die Meldungen, die das Feld bei falscher Eingabe setzt (E-Mail, Kommunikationsnummer), aus dem Statusmonitor.</summary>
+        Public Sub resetStatus()
+            StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_EMAIL_STD.Channel))
+            StatusMonitor.EventHandling.resetStatusMonitorSub(Me, CStr(Galnelio.Controls.StatusMonitor.Message.FALSCHEEINGABE_KOMMUNIKATIONSNUMMER_STD.Channel))
+        End Sub
+    End Class
+
 End Namespace
+
+''' <summary>Die Sortierrichtung einer Liste (FrmWechselrichter.3 setzt sie an der Galnelio-Liste).</summary>
+Public Enum SortDirection
+    Ascending
+    Descending
+End Enum
 
 Namespace Galnelio.Controls.Navigation
 
