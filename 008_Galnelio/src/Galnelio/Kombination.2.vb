@@ -172,7 +172,7 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
         Dim arrStrecken As KabelStrecke()
 
         If p_mArrVerschaltungen IsNot Nothing Then
-            arrAllKabelStrecken = p_mArrVerschaltungen.Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
+            arrAllKabelStrecken = If(p_mArrVerschaltungen.Verkabelung?.KabelStreckeListeArr?.getkabelstreckenlistenarr(), New KabelStreckeListe() {})
 
             For I = 0 To arrAllKabelStrecken.Length - 1
                 mKabelStreckenListe = arrAllKabelStrecken(I)

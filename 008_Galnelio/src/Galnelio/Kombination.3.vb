@@ -76,7 +76,7 @@ Partial Public Class Kombination
                 addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * m_arrVerschaltungen(index).AcVerbindung.Anzahl, 1, m_arrVerschaltungen(index).AcVerbindung.Buchse, akkumulatoren), True)
             End If
 
-            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr IsNot Nothing Then
+            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr() IsNot Nothing Then
                 For Each strecke As Global.Datentypen.KabelStreckeListe In m_arrVerschaltungen(index).Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
                     For Each kabel As Global.PVscout.Artikel.KabelStrecke In strecke.getKabelStreckenListen
                         If kabel.StreckenTyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
@@ -107,11 +107,11 @@ Partial Public Class Kombination
                 addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * m_arrVerschaltungen(index).DcVerbindung.Anzahl, 1, m_arrVerschaltungen(index).DcVerbindung.Buchse, akkumulatoren), True)
             End If
 
-            ' This fills KabelStreckeSteckerList for all Verschaltungen, and it must run before
+            ' This fills the wiring's plug list (Verkabelung.SteckerBuchseListe) for all Verschaltungen, and it must run before
             ' the list is read below.
             calcbuchsenundSteckerAlvavel()
 
-            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe IsNot Nothing Then
+            If m_arrVerschaltungen(index).Verkabelung IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe IsNot Nothing AndAlso m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getSteckerBuchseListe() IsNot Nothing Then
                 For Each buchse As Global.Datentypen.SteckerBuchse In m_arrVerschaltungen(index).Verkabelung.SteckerBuchseListe.getSteckerBuchseListe()
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Buchse, akkumulatoren), True)
                     addArtikelZuStueckliste(p_bill, Projekt.StuecklistenNameKombinationen, p_DachID, p_FeldID, New Stueckliste.BillOfMaterialsItem(-1, AnzahlString * buchse.Anzahl, 1, buchse.Stecker, akkumulatoren), True)
@@ -137,7 +137,7 @@ Partial Public Class Kombination
     ''' </summary>
     Private Sub calcbuchsenundSteckerAlvavel()
         For Each aktVerschaltung As Verschaltung In Verschaltungen
-            If aktVerschaltung.Verkabelung IsNot Nothing AndAlso aktVerschaltung.Verkabelung.KabelStreckeListeArr IsNot Nothing Then
+            If aktVerschaltung.Verkabelung IsNot Nothing AndAlso aktVerschaltung.Verkabelung.KabelStreckeListeArr IsNot Nothing AndAlso aktVerschaltung.Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr() IsNot Nothing Then
                 For Each kabel As Global.Datentypen.KabelStreckeListe In aktVerschaltung.Verkabelung.KabelStreckeListeArr.getkabelstreckenlistenarr()
                     'll MPPBuchse
                     Dim buchse1 As Galnelio.Artikel.Verbindung

@@ -14,8 +14,7 @@ Partial Public Class Kombination
     Public Function getAnzahlStraenge() As Int32
         Dim AnzahlStraenge As Int32 = 0
         For Each verschaltung As Verschaltung In Me.Verschaltungen
-            ' Each Verschaltung is counted once, without its occurrence count. A missing module
-            ' throws.
+            ' Each Verschaltung is counted once, without its occurrence count.
             AnzahlStraenge += verschaltung.berechneAnzahlStraenge()
         Next
         Return AnzahlStraenge
