@@ -10,4 +10,5 @@ Public Enum enumDachModus
     GRUNDFLAECHE
     ' Written from its callers (ModPVscout.58 g_dlgMain_RoofSelectedChanged): the roof is being edited.
     Bearbeiten
+    none
 End Enum
