@@ -110,12 +110,12 @@ Partial Public Class PrintRangeAuslegung
         ' Returning Nothing from an Integer function yields 0, so a missing circuit counts as zero
         ' modules.
         If p_verschlatung Is Nothing Then Return Nothing
-        Dim tmp As Data() = DirectCast(p_verschlatung.Anschlussklemmen.ToArray(), Data())
+        Dim tmp As Global.Datentypen.Anschlussklemme() = p_verschlatung.Anschlussklemmen.ToArray()
         Dim ret As Integer = 0
-        For Each akl As Data In tmp
+        For Each akl As Global.Datentypen.Anschlussklemme In tmp
             ' Empty terminal entries are skipped and add nothing to the count.
             If akl IsNot Nothing Then
-                ret += akl.getAnzahlVerschaltungen
+                ret += akl.getAnzahlModule
             End If
         Next
         Return ret
