@@ -7,6 +7,8 @@ Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
     Public Class DachInfo
 
         Public Property DachID As Integer
+        ''' <summary>Der MPP-Tracker, an dem das Dach hängt (von den Ausdrucken gelesen; 0, bis eine Verschaltung ihn setzt).</summary>
+        Public Property MPP As Integer
         ''' <summary>ID des gezeichneten Daches, aus dem dieser Eintrag stammt.</summary>
         Public Property OriginaleDachID As Integer
         Public Property Dachname As String
