@@ -68,6 +68,14 @@ Namespace Galnelio.Druck
       Return Me.GetType().Name
     End Function
 
+    ''' <summary>Ob dieser Bereich der letzte der Druckmaschine ist (von den Bereichen her geschrieben, die es lesen).</summary>
+    Public ReadOnly Property IsLastPrintRange As Boolean
+      Get
+        If m_PrintEngine Is Nothing OrElse m_PrintEngine.ListPageRages.Count = 0 Then Return True
+        Return m_PrintEngine.ListPageRages(m_PrintEngine.ListPageRages.Count - 1) Is Me
+      End Get
+    End Property
+
   End Class
 
 End Namespace

@@ -1529,6 +1529,33 @@ Namespace Galnelio.PVscout
 
     End Function
 
+    ' Die folgenden Mitglieder sind von ihren Aufrufern (der Zusammenfassung) her geschrieben.
+
+    ''' <summary>Die Sprache des Ausdrucks: die Sprache des Programms.</summary>
+    Public ReadOnly Property Sprache As System.Globalization.CultureInfo
+      Get
+        Return Global.Galnelio.Sprache.Sprache.CurrentCultureInfo
+      End Get
+    End Property
+
+    ''' <summary>Die Druckart des Ausdrucks (0 = normal), von der die Abstände der Zusammenfassung abhängen.</summary>
+    Public Property Druckmodus As Integer
+
+    ''' <summary>Die Beschriftung zum Textschlüssel p_TextKey in der Sprache des Ausdrucks, wie getText.</summary>
+    Public Function getLabel(ByVal p_TextKey As String, Optional ByVal p_Sprache As System.Globalization.CultureInfo = Nothing) As String
+      Return getText(p_TextKey)
+    End Function
+
+    ''' <summary>Eine Zeile Text über die Breite des Bereichs, wie doPrintHeadlineSub; gibt ihre Höhe zurück.</summary>
+    Public Function LineHeight(ByVal p_auchDrucken As Boolean, ByVal p_printingArea As RectangleF, ByVal p_Text As String) As Single
+      Return doPrintHeadlineSub(p_auchDrucken, p_printingArea, p_Text)
+    End Function
+
+    ''' <summary>Der Rahmen der Seite in der Sprache p_Sprache (der des Ausdrucks), mit den Angaben des Anwenders, wie doPrintFrame.</summary>
+    Public Overloads Function doPrintFrame(ByVal p_auchDrucken As Boolean, ByVal p_Sprache As System.Globalization.CultureInfo, ByVal p_HauptUeberschrift As String, ByVal p_ExtraInfos As Boolean, ByVal p_ForceBanner As Boolean, ByVal p_akutelleDZ As Global.Galnelio.Dachzeichnung.Data.Dachzeichnung) As RectangleF
+      Return doPrintFrame(p_auchDrucken, True, p_HauptUeberschrift, p_ExtraInfos, p_ForceBanner, p_akutelleDZ)
+    End Function
+
   End Class
 
 End Namespace
