@@ -434,6 +434,15 @@ Public Class StandortListe
 
     End Function
 
+    ''' <summary>
+    ''' Der Name der tiefsten angegebenen Ebene (Land, Bundesland, Region, Ort), wie der Standort ihn
+    ''' hält; von den Ausdrucken her geschrieben, die die Ebenen so nacheinander lesen.
+    ''' </summary>
+    Public Function getValueByName(ByVal ParamArray p_Namen() As String) As String
+        If p_Namen Is Nothing OrElse p_Namen.Length = 0 Then Return String.Empty
+        Return p_Namen(p_Namen.Length - 1)
+    End Function
+
     Public Function getLandFromID(ByVal p_Kontinent As Integer, ByVal p_Land As Integer) As String
 
         Dim landNummer As Integer

@@ -131,8 +131,8 @@ Partial Public Class PrintRangeZusammenfassung
         ' Each roof with a Velterex origin and a terrain category prints its own row. Any other
         ' roof sets the flag for one shared fallback row.
         For Each bdbeh In m_DDZ
-            If TypeOf bdbeh.getOrigin Is Global.PVscout.BaseGestellsystem.Velterex AndAlso DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).Gelaendekategorie IsNot Nothing Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).Gelaendekategorie.ToString(), x_pos_Right, "", 0.0F, False)
+            If TypeOf bdbeh.getOrigin Is Global.PVscout.BaseGestellsystem.Velterex AndAlso DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).GelaendekategorieVerfeinerung IsNot Nothing Then
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(325) & "", DirectCast(bdbeh.getOrigin, Global.PVscout.BaseGestellsystem.Velterex).GelaendekategorieVerfeinerung.ToString(), x_pos_Right, "", 0.0F, False)
             Else
                 kategorieFehlt = True
             End If
@@ -154,9 +154,9 @@ Partial Public Class PrintRangeZusammenfassung
             ' handled below, only the topology row appears.
             If TypeOf DDZ.getOrigin Is Global.PVscout.BaseGestellsystem.Velterex Then
                 moVelterex = DirectCast(DDZ.getOrigin, Global.PVscout.BaseGestellsystem.Velterex)
-                If moVelterex.Topologie IsNot Nothing Then
-                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(725), moVelterex.Topologie.ToString(), x_pos_Right, "", 0.0F, False)
-                    moVelterexTopologie = DirectCast(moVelterex.Topologie, Topologie)
+                If moVelterex.StandortTopologie IsNot Nothing Then
+                    p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(725), moVelterex.StandortTopologie.ToString(), x_pos_Right, "", 0.0F, False)
+                    moVelterexTopologie = DirectCast(moVelterex.StandortTopologie, Topologie)
 
                     ' Topology 1 prints beam grid, cross offset and x offset.
                     If moVelterexTopologie = Topologie.VELTEREX_TOPOLOGIE_1 Then
