@@ -402,7 +402,7 @@ Partial Public Class PrintRangeAuslegung
             '-----
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
 
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.getVorgangsAuslegung().Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
         End If
 
         ' Leaves a 2-unit gap between the text and the diagram.
