@@ -270,8 +270,8 @@ Namespace Galnelio.PVscout
             If listeDerAnschluesse.Count > 0 Then
                 ZeichneWechselrichter(FuereLeitungenZusammen(ZeichenDCFreischalter(FuereLeitungenZusammen( _
                     zeicheneYStecker(listeDerAnschluesse, rechteckYStecker, 1, zeichenBegLeitung, rechteckAllerStraenge), _
-                    leitungszusammenFuehrung1, rechteckMittelstueck, p_Verschaltung.DCFreischalter.Artikel.AnzahlEingaenge * 2, -1, 0), _
-                    rechteckMittelstueck, rechteckDCF, p_Verschaltung.DCFreischalter.Artikel.AnzahlEingaenge * 2), _
+                    leitungszusammenFuehrung1, rechteckMittelstueck, p_Verschaltung.DCFreischalter.Freischalter.StranganzahlMax_Eingang * 2, -1, 0), _
+                    rechteckMittelstueck, rechteckDCF, p_Verschaltung.DCFreischalter.Freischalter.StranganzahlMax_Eingang * 2), _
                     leitungszusammenFuehrung4, rechteckWR, p_Verschaltung.Wechselrichter.AnzahlEingaenge * 2, -1, 0), _
                     rechteckWR, p_Verschaltung.Wechselrichter.AnzahlEingaenge * 2, mitAnschlussStecker, False)
             End If
