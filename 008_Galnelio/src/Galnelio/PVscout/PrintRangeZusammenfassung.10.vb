@@ -52,7 +52,7 @@ Namespace Galnelio.PVscout
 
                             If arrStr.Length > 1 AndAlso arrStr(0) = Me.m_Kombination.PVSpeicher.Artikelnummer Then
                                 ' CType throws if the article found is not a Wechselrichterpaket.
-                                WR_PV = CType(Global.PVscout.Artikel.Base.getArtikelByNr(arrStr(1)), Global.PVscout.Artikel.Wechselrichterpaket)
+                                WR_PV = CType(ModPVscout.holeWRpaket(arrStr(1)), Global.PVscout.Artikel.Wechselrichterpaket)
                                 If WR_PV IsNot Nothing Then
                                     p_printingArea = Me.PrintEngine.doPrintKeyValueUnit(p_printingArea, Galnelio.Sprache.Sprache.getText(57300), Me.m_fontsKey, WR_PV.ToString(), addWidth, Me.m_fontsValue, "", 0, Nothing, False, False)
                                 End If

@@ -66,7 +66,7 @@ Partial Public Class PrintRangeZusammenfassung
         Dim faktor As Decimal = g_projekt.getKorrekturwert()
 
         p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
-                CStr(FormatiereWert(Math.Round(CDec(m_Kombination.berechneJahresertrag(True, True, CDbl(faktor)))), "", Me.PrintEngine.getText(""))), _
+                CStr(FormatiereWert(Math.Round(CDec(m_Kombination.getJahresertrag_kWh(True, True, CDbl(faktor)))), "", Me.PrintEngine.getText(""))), _
                 left, "", 0.0F, False)
 
         ' Without an active utilisation check the block ends after the value lines.

@@ -56,12 +56,12 @@ Partial Public Class PrintRangeZusammenfassung
 
             'Speicher
             If Not m_Kombination.Speicher Is Nothing AndAlso m_Kombination.Speicher.Kapazitaet > 0.0 Then
-                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_anderer_speicher") & ":", m_fontsKey, m_Kombination.Speichertyp.Bezeichnung, right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_anderer_speicher") & ":", m_fontsKey, m_Kombination.Speicher.Bezeichnung, right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
                 ' The storage type is always shown for a storage with positive capacity. The
                 ' capacity is shown only when storage details are enabled.
                 If SpeicherdetailsAnzeigen() Then
-                    p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_speicherkapazitaet") & ":", m_fontsKey, m_Kombination.GesamtSpeicherkapazitaet.ToString("0.0"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+                    p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_speicherkapazitaet") & ":", m_fontsKey, m_Kombination.Speicher.Kapazitaet.ToString("0.0"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
                 End If
             End If
 
@@ -85,7 +85,7 @@ Partial Public Class PrintRangeZusammenfassung
             End If
 
             'Stromverbrauchsdeckung
-            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_deckungsgrad"), m_fontsKey, g_projekt.Stromverbrauchsdeckung.ToString("0.0") & " % / " & (m_Kombination.Deckungsgrad * 100.0).ToString("0.0") & " %", right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_deckungsgrad"), m_fontsKey, g_projekt.Stromverbrauchsdeckung.ToString("0.0") & " % / " & (m_Kombination.AutakieGrad_Absolut * 100.0).ToString("0.0") & " %", right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
             'Autarkie
             p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_autarkie"), m_fontsKey, g_projekt.Autarkiewunsch.ToString("0.0") & " % / " & (m_Kombination.getAutarkieGrad * 100.0).ToString("0.0") & " %", right_spalte, m_fontsValue, "", 0, Nothing, False, False)
@@ -94,12 +94,12 @@ Partial Public Class PrintRangeZusammenfassung
 
             ' Production and the direct-use rows below are scaled by the shading reduction. The
             ' feed-in rows print their values unscaled.
-            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_stromverbrauch_nach_wunsch"), m_fontsKey, (m_Kombination.Prognostizierte_Produktion * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_stromverbrauch_nach_wunsch"), m_fontsKey, (m_Kombination.JahresErtrag_kWh(False) * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
-            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_gesamtVerbrauchDenn"), m_fontsKey, (m_Kombination.Prognostizierte_DirektverbrauchDEWI * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_gesamtVerbrauchDenn"), m_fontsKey, (m_Kombination.DirektVerbrauchOhnePVSpeicher_kWh * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
             'Einspeisung ins Netz
-            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_importierte_lastprofile_einspeisung"), m_fontsKey, m_Kombination.PrognostizierterUeberschussDEWIohneLV.ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+            p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_importierte_lastprofile_einspeisung"), m_fontsKey, m_Kombination.EingespeisstNetzOhnePVSpeicher_kWh.ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
             ' Same condition as the storage block above, so the storage result rows appear exactly
             ' when the storage type is printed.
@@ -107,11 +107,11 @@ Partial Public Class PrintRangeZusammenfassung
 
                 p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, " ", m_fontsValue, String.Empty, right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
-                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_stromverbrauch_nach_wunsch_speicher"), m_fontsKey, (m_Kombination.Prognostizierte_ProduktionSpeicher * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_stromverbrauch_nach_wunsch_speicher"), m_fontsKey, (m_Kombination.JahresErtrag_kWh(False) * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
-                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_direktverbrauch_speicher"), m_fontsKey, (m_Kombination.Prognostizierte_DirektverbrauchSpeicher * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_direktverbrauch_speicher"), m_fontsKey, (m_Kombination.DirektVerbrauch_kWh * (1.0 - PropotionaleAbnahme)).ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
 
-                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_einspeisung_speicher"), m_fontsKey, m_Kombination.PrognostizierterUeberschussSpeicher.ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
+                p_printingArea = CType(PrintEngine, Galnelio.PVscout.PrintEngine).doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("string_zusammenfassung_einspeisung_speicher"), m_fontsKey, m_Kombination.EingespeistNetz_kWh.ToString("N0") & " " & PrintEngine.getText("string_unit_kWhProjahr"), right_spalte, m_fontsValue, "", 0, Nothing, False, False)
             End If
 
         End If

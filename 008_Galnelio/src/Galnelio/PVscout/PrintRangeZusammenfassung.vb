@@ -380,7 +380,7 @@ Namespace Galnelio.PVscout
             ' active and building height or width is zero. It also needs the first roof to have a
             ' non-Velterex Traeger and LP4_2 to be off.
             If (m_GelaendeKategorie.IsManuell OrElse m_Windlastzone.IsManuell OrElse m_Schneelastzone.IsManuell) Or (g_projekt.StatikAktiv AndAlso (g_projekt.Gebaeudehoehe = 0D OrElse g_projekt.Gebaeudebreite = 0D)) Then
-                If g_projekt IsNot Nothing AndAlso getDach(0) IsNot Nothing AndAlso getDach(0).Traeger IsNot Nothing AndAlso Not allow_ZusammenfassungLP4_2() AndAlso Not TypeOf getDach(0).Traeger Is Global.PVscout.BaseGestellsystem.Velterex Then
+                If g_projekt IsNot Nothing AndAlso m_DDZ IsNot Nothing AndAlso m_DDZ.Count > 0 AndAlso m_DDZ(0).Traeger IsNot Nothing AndAlso Not allow_ZusammenfassungLP4_2() AndAlso Not TypeOf m_DDZ(0).Traeger Is Global.PVscout.BaseGestellsystem.Velterex Then
                     hinweis = hinweis & "" & PrintEngine.getLabel("")
 
                     If p_StatikDrucken Then
