@@ -83,9 +83,9 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' On a double-sided roof the roof azimuth is ignored and the module is turned by 180
         ' instead. The result is then normalised.
-        ausrichtung = pvm.Richtung + p_ddz.Ausrichtung_grad
+        ausrichtung = pvm.Ausrichtung_Grad + p_ddz.Ausrichtung_grad
         If p_ddz.isDoppelseitig Then
-            ausrichtung = pvm.Richtung + 180
+            ausrichtung = pvm.Ausrichtung_Grad + 180
         End If
 
         ausrichtung = normalisiereWinkel(ausrichtung)

@@ -257,7 +257,7 @@ Partial Public Class PrintRangeDachzeichnung
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 
-                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.Tiefe), PrintEngine.getText(""), rc, rcWert, rcEinheit)
+                        rc = PrintEngine.doPrintDreispaltig(PrintEngine.getText(""), CStr(objGiebelgaube.d_Schraege_m), PrintEngine.getText(""), rc, rcWert, rcEinheit)
                         rcWert.Y = rc.Y
                         rcEinheit.Y = rc.Y
 

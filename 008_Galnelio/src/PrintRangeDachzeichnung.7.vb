@@ -59,7 +59,7 @@ Partial Public Class PrintRangeDachzeichnung
         f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top, p_printingArea.Width, 5.0F)
         PrintEngine.doPrintLine(f_pen, f_rechteck.X, f_rechteck.Top, f_rechteck.Right, f_rechteck.Top)
 
-        x_matrix = Galnelio.Strangverschaltung.Strangverschaltung.getStrangverschaltung(p_DDZ)
+        x_matrix = p_DDZ.getStrangverschaltungMatrix()
 
         calcAbmessungenStrangverschaltungDeckblatt(p_printingArea, f_font, x_matrix,
                                                    f_hoeheZeileInTabelle_px,

@@ -260,7 +260,7 @@ Partial Public Class PrintRangeDachzeichnung
         p_recItem.Height = getTextDimension(PrintEngine, p_nameObject, p_fontString, p_pathObjekt.GetBounds.Width).Height
 
         Select Case p_FormDesDachausschnittes
-            Case enumDisturbObjektType.Kreis
+            Case enumDisturbObjektType.KaminRund, enumDisturbObjektType.GaubeKreis
                 p_recItem.X = p_pathObjekt.GetBounds.X + (p_pathObjekt.GetBounds.Width / 2) - p_recItem.Width / 2
                 p_recItem.Y = p_pathObjekt.GetBounds.Y + (p_pathObjekt.GetBounds.Height / 2) - p_recItem.Height / 2
             Case Else

@@ -111,6 +111,7 @@ Namespace Global.Galnelio.Strangverschaltung
 
         Public Sub addItem(ByVal p_WRNummer As Integer, ByVal p_WR As IWechselrichter, ByVal p_StrangNummerWR As Integer, ByVal p_col As Color)
             addItem(New StrangverschaltungItem(p_WRNummer, p_WR, p_StrangNummerWR), p_col)
+            merkeWechselrichter(p_WRNummer, p_WR)
         End Sub
 
         ''' <summary>

@@ -1,6 +1,6 @@
 Imports Galnelio.Sprache
 Imports Galnelio.Typ.Sprache
-Imports Style = Galnelio.Forms.Style
+'Imports Style = Galnelio.Forms.Style
 
 Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDachzeichnung
@@ -434,7 +434,7 @@ Partial Public Class PrintRangeDachzeichnung
             'Dachteil-Farben:
             m_colDachSchraeg = FarbeSW_DachSchraeg()
             ' The flat roof uses the same style colour in both print modes.
-            m_colDachFlach = Style.Color.Roof.RoofBackColorFlat
+            m_colDachFlach = Style.Color.Roof.getFlatroofBackColor()
             m_colDachRand = FarbeSW_DachRand()
 
             ' Rafter fill and rafter edge share one colour, so the rafter outline does not stand
@@ -465,7 +465,7 @@ Partial Public Class PrintRangeDachzeichnung
         Else
             'Dachteil-Farben:
             m_colDachSchraeg = Style.Color.Roof.getRoofBackColor(True)
-            m_colDachFlach = Style.Color.Roof.RoofBackColorFlat
+            m_colDachFlach = Style.Color.Roof.getFlatroofBackColor()
             m_colFlachdachRand = Farbe_FlachdachRand()
             m_colDachRand = Style.Color.Roof.getRoofBorderColor(True)
 
@@ -614,7 +614,7 @@ Partial Public Class PrintRangeDachzeichnung
         m_penDachRand = New Pen(m_colDachRand)
 
         'Bei FiDo/FiDu oder Flachdach:
-        If Not m_DDZ Is Nothing AndAlso (DDTNicht_kein_Sattel_Dach(Galnelio.Dachzeichnung.Data.Dachzeichnung.getType(m_DDZ)) Or FDTFlachdach(Galnelio.Dachzeichnung.Data.Dachzeichnung.getType(m_DDZ))) Then
+        If Not m_DDZ Is Nothing AndAlso (DDTNicht_kein_Sattel_Dach(m_DDZ.Dachart) Or FDTFlachdach(m_DDZ.Dachart)) Then
             ' For these roof types the general roof-edge pen is replaced by one in the flat-roof
             ' edge colour. The pen created just above is then no longer referenced by this field.
             m_penDachRand = New Pen(m_colFlachdachRand)
@@ -623,7 +623,7 @@ Partial Public Class PrintRangeDachzeichnung
         ' m_penFlachdachRand is only assigned when a drawing is set and one of the two roof-type
         ' checks holds. Otherwise it keeps whatever it held before, which is Nothing on the first
         ' call, so code drawing with it must cope with that.
-        If Not m_DDZ Is Nothing AndAlso (DDTNicht_kein_Sattel_Dach(Galnelio.Dachzeichnung.Data.Dachzeichnung.getType(m_DDZ)) Or FDTFlachdach(Galnelio.Dachzeichnung.Data.Dachzeichnung.getType(m_DDZ))) Then
+        If Not m_DDZ Is Nothing AndAlso (DDTNicht_kein_Sattel_Dach(m_DDZ.Dachart) Or FDTFlachdach(m_DDZ.Dachart)) Then
             m_penFlachdachRand = New Pen(m_colFlachdachRand)
         End If
 

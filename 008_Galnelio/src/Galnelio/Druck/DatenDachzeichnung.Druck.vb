@@ -1,0 +1,60 @@
+Imports System.Drawing
+Imports System.Drawing.Drawing2D
+Imports Galnelio.Dachzeichnung
+
+Namespace PVscout.Dachzeichnung
+
+    ' Werte der Dachzeichnung, die die Ausdrucke (Dachzeichnung, Zusammenfassung) lesen, von ihren
+    ' Aufrufern her geschrieben: Pfade aus den Regionen, die die Zeichnung hält; was keine Quelle in
+    ' ihr hat, ist ein gehaltener Wert (leer, bis die Eingabe ihn setzt).
+    Partial Public Class DatenDachzeichnung
+
+        ''' <summary>Die Schienen des Gestells (seine Träger).</summary>
+        Public Function getGestellSchienen(ByVal p_wunschIndex As Integer) As GraphicsPath()
+            Return Me.getEckpunkteVonLinksUnten_m(ArtDerRegions.Traeger, p_wunschIndex, False)
+        End Function
+
+        ''' <summary>Die Konterlattung: sie liegt auf den Sparren.</summary>
+        Public Function getKonterlattung() As GraphicsPath()
+            Return Me.getEckpunkteVonLinksUnten_m(ArtDerRegions.Sparren, -1, False)
+        End Function
+
+        ''' <summary>Die Flächen der hochkant liegenden Module.</summary>
+        Public Function getModulflaechenHochkant(ByVal p_wunschIndex As Integer) As GraphicsPath()
+            Return Me.getPVModuleHochEckpunkteVonLinksUnten_m(p_wunschIndex)
+        End Function
+
+        ''' <summary>Die Flächen der quer liegenden Module.</summary>
+        Public Function getModulflaechenQuer(ByVal p_wunschIndex As Integer) As GraphicsPath()
+            Return Me.getPVModuleQuerEckpunkteVonLinksUnten_m(p_wunschIndex)
+        End Function
+
+        ''' <summary>Die Maßpfeile, die zur Zeichnung gesetzt sind (seitlich, unten, schräg).</summary>
+        Public Property MasspfeileSeite As New List(Of PointF)
+        Public Property MasspfeileUnten As New List(Of PointF)
+        Public Property MasspfeileSchraeg As New List(Of PointF)
+
+        Public Function getMasspfeileSeite() As PointF()
+            Return MasspfeileSeite.ToArray()
+        End Function
+
+        Public Function getMasspfeileUnten() As PointF()
+            Return MasspfeileUnten.ToArray()
+        End Function
+
+        Public Function getMasspfeileSchraeg() As PointF()
+            Return MasspfeileSchraeg.ToArray()
+        End Function
+
+        ''' <summary>Der Lageplan, die Auslegungsblöcke und die Strangverschaltung, die zur Zeichnung gehören.</summary>
+        Public Property Lageplan As Object
+        Public Property Auslegungsblock As IList
+        Public Property Strangverschaltung As Object
+
+        ''' <summary>Die Sockelhöhe des Gebäudes (mm) und ob die Anlage am Boden steht.</summary>
+        Public Property Sockelhoehe As Decimal
+        Public Property Bodenmontage As Boolean
+
+    End Class
+
+End Namespace
