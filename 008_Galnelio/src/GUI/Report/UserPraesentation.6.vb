@@ -53,8 +53,8 @@ Partial Class UserPraesentation
         If Me.checkAngebot.Enabled Then
             Me.checkAngebot.Checked = True
         End If
-        If Me.checkBaustellenMappe.Enabled Then
-            Me.checkBaustellenMappe.Checked = True
+        If Me.checkBaustellenMappeDruck.Enabled Then
+            Me.checkBaustellenMappeDruck.Checked = True
         End If
         If Me.checkZERT_NL.Enabled Then
             Me.checkZERT_NL.Checked = True
@@ -87,8 +87,8 @@ Partial Class UserPraesentation
         If Me.checkAngebot.Enabled Then
             Me.checkAngebot.Checked = True
         End If
-        If Me.checkBaustellenMappe.Enabled Then
-            Me.checkBaustellenMappe.Checked = True
+        If Me.checkBaustellenMappeDruck.Enabled Then
+            Me.checkBaustellenMappeDruck.Checked = True
         End If
         If Me.cB_LieferscheinBaumarkt.Enabled Then
             Me.cB_LieferscheinBaumarkt.Checked = True

@@ -180,6 +180,8 @@ Namespace GUI.Report
         Friend WithEvents check_Enersure As New Galnelio.Controls.CheckBoxLanguage
         Friend WithEvents checkLageplan As New Galnelio.Controls.CheckBoxLanguage
         Friend WithEvents checkAngebot As New Galnelio.Controls.CheckBoxLanguage
+        ' Die Baustellenmappe als Ausdruck (die Vorauswahl checkBaustellenmappe() trägt denselben Namen, daher Druck).
+        Friend WithEvents checkBaustellenMappeDruck As New Galnelio.Controls.CheckBoxLanguage
         Friend WithEvents checkZERT_NL As New Galnelio.Controls.CheckBoxLanguage
         Friend WithEvents checkZertVersElement As New Galnelio.Controls.CheckBoxLanguage
         Friend WithEvents checkZertifikat As New Galnelio.Controls.CheckBoxLanguage

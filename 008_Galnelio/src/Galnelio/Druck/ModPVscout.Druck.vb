@@ -2,15 +2,15 @@
 Partial Public Module ModPVscout
 
     ''' <summary>
-    ''' Der Bezugsfaktor der Ertragsberechnung für die Werte der Zusammenfassung (spezifischer Ertrag,
-    ''' Performance Ratio): 1, der ungedämpfte Bezug.
+    ''' Der Dämpfungsfaktor der Ertragsberechnung für die Werte der Zusammenfassung (spezifischer
+    ''' Ertrag, Performance Ratio): der Abriegelungsfaktor, den ModPVscout.71 an derselben Stelle gibt.
     ''' </summary>
     Public Function getReferenz() As Double
-        Return 1.0
+        Return getAbriegelungsfaktor()
     End Function
 
-    ''' <summary>Die DC-Optimierer der Elektrik: die der DC-Optimierer-Datenbank.</summary>
-    Public Function getElektrikIDCOptimierer() As IList
+    ''' <summary>Die DC-Optimierer der Elektrik: die der DC-Optimierer-Datenbank (die Artikel tragen keinen Typ, nach dem p_Typ filtern könnte).</summary>
+    Public Function getElektrikIDCOptimierer(Optional ByVal p_Typ As Object = Nothing) As IList
         Return getDCOptimizerDatabase()
     End Function
 

@@ -10,6 +10,11 @@ Namespace Galnelio.Log
             Log.Add("Fehler: " & p_Text)
         End Sub
 
+        ''' <summary>Ein Fehler mit seiner Ausnahme (von den Seiten her geschrieben, die so protokollieren): Text und Meldung der Ausnahme.</summary>
+        Public Sub ErrorException(ByVal p_Text As String, ByVal p_ex As Exception)
+            [Error](p_Text & If(p_ex Is Nothing, String.Empty, " " & p_ex.Message))
+        End Sub
+
         ''' <summary>Das Protokoll schreibt jeden Eintrag sofort; es bleibt nichts zu schreiben.</summary>
         Public Sub Flush()
         End Sub
