@@ -400,7 +400,7 @@ Partial Public Class PrintRangeAuslegung
             '-----
             ' der KeyValueBlock
             '-----
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getZeitintervallIstTag()).ToString("") & "", printedChildsWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Verschaltung_Prozent(p_verschaltung, getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor()).ToString("") & "", printedChildsWidth, "", 0)
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("") & "", p_verschaltung.getNominalVerschaltungsLeistung(True, True, g_projekt.Einstellungen).ToString("") & "", printedChildsWidth, "", 0)
         End If

@@ -291,7 +291,7 @@ Namespace Galnelio.PVscout
                                            rowHeight)
 
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.GetText(""), _
-                                           p_kabelstrecke.Bezeichnung, _
+                                           p_kabelstrecke.ToString(), _
                                            indend, _
                                            String.Empty, _
                                            rowHeight)
