@@ -1,14 +1,6 @@
 ' Mitglieder von ModPVscout, die die Ausdrucke rufen, von ihren Aufrufern her geschrieben.
 Partial Public Module ModPVscout
 
-    ''' <summary>
-    ''' Der Dämpfungsfaktor der Ertragsberechnung für die Werte der Zusammenfassung (spezifischer
-    ''' Ertrag, Performance Ratio): der Abriegelungsfaktor, den ModPVscout.71 an derselben Stelle gibt.
-    ''' </summary>
-    Public Function getReferenz() As Double
-        Return getAbriegelungsfaktor()
-    End Function
-
     ''' <summary>Die DC-Optimierer der Elektrik: die der DC-Optimierer-Datenbank (die Artikel tragen keinen Typ, nach dem p_Typ filtern könnte).</summary>
     Public Function getElektrikIDCOptimierer(Optional ByVal p_Typ As Object = Nothing) As IList
         Return getDCOptimizerDatabase()

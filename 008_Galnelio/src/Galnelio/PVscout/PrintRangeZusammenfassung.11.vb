@@ -33,7 +33,7 @@ Partial Public Class PrintRangeZusammenfassung
                g_projekt.getErtragsvorgabe().getWerte().getSpezifischerErtrag() <> _
                    ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW( _
                      m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), _
-                     ModPVscout.getTemperatrurarray(), ModPVscout.getReferenz() _
+                     ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor() _
                    ) AndAlso _
                g_projekt.getErtragsvorgabe().getWerte().getSpezifischerErtrag() <> 0 Then
 
@@ -41,7 +41,7 @@ Partial Public Class PrintRangeZusammenfassung
             Else
                 spezErtrag = CDec(ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW( _
                       m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), _
-                      ModPVscout.getTemperatrurarray(), ModPVscout.getReferenz() _
+                      ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor() _
                     ))
             End If
 
@@ -58,7 +58,7 @@ Partial Public Class PrintRangeZusammenfassung
         p_printingArea = doPrintKeyValueUnit(p_printingArea, CStr(Me.PrintEngine.getText("") & " PR"), _
                 CStr(FormatiereWert(Math.Round(CDec(ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent( _
                       m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), _
-                      ModPVscout.getTemperatrurarray(), ModPVscout.getReferenz() _
+                      ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor() _
                     ))), "", Me.PrintEngine.getText(""))), _
                 left, "", 0.0F, False)
 
