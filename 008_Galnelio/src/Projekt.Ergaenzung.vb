@@ -74,6 +74,13 @@ Partial Public Class Projekt
     Public Property VerschattungBerechnet As Boolean
     Public Property g_gk As Boolean
 
+    ' Written from its callers (UserStandort.2.vb saveGK): whether the site lies on an island or on the coast.
+    Public Class Standortlage
+        Public Property istAktiv As Boolean
+    End Class
+    Public Property g_Insel As New Standortlage
+    Public Property g_Kueste As New Standortlage
+
     ''' <summary>Die Ballastberechnung des Velterex-Gestells.</summary>
     Public Property VelterexBallastBerechnet As Boolean
     Public Property VelterexFlaechenlast As Decimal
@@ -116,6 +123,8 @@ Partial Public Class Projekt
         End Sub
 
         Public Property KonsistenzlastgangErzwingen As Boolean
+        ' Written from its callers (GUI/Auslegung/UserAuslegung.3.vb, ausl13): whether the yield is computed EEG-conform; off until set.
+        Public Property isEEGKonform As Boolean
         Public Property SpeicherKapazitaetenErweitert As Galnelio.Typ.EntscheidungErweitert
 
         Public ReadOnly Property Einspeiseregelung As Galnelio.Typ.Einspeiseregelung
@@ -284,5 +293,192 @@ Partial Public Class Projekt
             Return New VerbrauchDaten(Me)
         End Get
     End Property
+
+
+    ' ---- Written from their callers (kern13) ----
+
+    ' ModPVscout.19.vb OpenProject: whether the project needs the location, weather or module
+    ' database to open; set by nothing yet, so an opened project needs none of them.
+    Public Property BenoetigtStandortdatenbank As Boolean
+    Public Property BenoetigtWetterdaten As Boolean
+    Public Property BenoetigtModuldatenbank As Boolean
+
+    ' ModPVscout.18.vb: whether the project holds a roof list with project infos, roof templates or
+    ' visualisations; the project holds none of these lists.
+    Public Function hatDaecherliste_ProjektInfos() As Boolean
+        Return False
+    End Function
+
+    Public Function hatDachzeichnungenListePrototypen() As Boolean
+        Return False
+    End Function
+
+    Public Function hatVisualisierungenListe() As Boolean
+        Return False
+    End Function
+
+    ' ModPVscout.18.vb: the project's roof list handed to the main window.
+    Public Function getDaecherliste_ProjektInfos() As Object
+        Return Daecherliste
+    End Function
+
+    ' ModPVscout.17.vb: the project data are marked as changed now.
+    Public Sub Projektdaten_Aktualisieren()
+        If Projektdaten IsNot Nothing Then Projektdaten.DatumAenderung = Now
+    End Sub
+
+    ' ModPVscout.15/.37: a holder of the roof drawing being edited (the generator's, the current environment's).
+    Public Class Dachzeichnungshalter
+        Public Property Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+        Public Sub setDachzeichnung(ByVal p_Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung)
+            Dachzeichnung = p_Dachzeichnung
+        End Sub
+    End Class
+    Public Property Generator As New Dachzeichnungshalter
+    Public Property aktuelleUmgebung As New Dachzeichnungshalter
+
+    ' Projekt.8.vb Equals: the minimum roof pitch, compared by its value; Nothing until set.
+    Public Class Mindestwert
+        Public Property Wert As Decimal
+    End Class
+    Private m_MindestDachneigung As Mindestwert
+
+    ' Projekt.8.vb isPrintable: the selected layout with its counts of parallel and serial rows;
+    ' Nothing until a layout is chosen, so the project is not printable before.
+    Public Class Reihenanzahl
+        Public Property Anzahl As Integer
+    End Class
+    Public Class Auslegungsauswahl
+        Public Property IsReihenParallel As New Reihenanzahl
+        Public Property IsReihenSeriell As New Reihenanzahl
+    End Class
+    Public Property SelectedAuslegung As Auslegungsauswahl
+
+    ' Projekt.2.vb (older RallaTix files): the key of the end piece among the rack's temporary
+    ' article numbers; a key, so it holds its own name.
+    Public Const ArtNr_MPT_Endstueck As String = "ArtNr_MPT_Endstueck"
+
+    ' Galnelio/Verschaltung.11.vb (ausl13): the project's roof variant, counted in systems (one per
+    ' roof drawing) ...
+    Public Class Dachvariantendaten
+        Public Property AnzahlSysteme As Integer
+    End Class
+    Public ReadOnly Property Dachvariante As Dachvariantendaten
+        Get
+            Return New Dachvariantendaten With {.AnzahlSysteme = Daecherliste.Count}
+        End Get
+    End Property
+
+    ' ... and the factor the power ratio is divided by: one per system.
+    Public Function berechneFaktoren() As Decimal
+        Return Dachvariante.AnzahlSysteme
+    End Function
+
+    ' ModPVscout.55.vb (modrest13): the configuration the yield files are read from: the database
+    ' folder and the registry sub key (none named in the code).
+    Public Class Konfiguration
+        Public ReadOnly Property DatenbankOrdner As String
+            Get
+                Return ModPfadangaben.getPfadDatabase()
+            End Get
+        End Property
+        Public Property registrySubOrder As String = String.Empty
+    End Class
+    Public ReadOnly Property MyConfig As New Konfiguration
+
+    ' PVscout/ModPVscout.11.vb (modrest13): the module type chosen for the project; Nothing until chosen.
+    Public Class Modulauswahl
+        Public Property ModulTyp As String
+    End Class
+    Public Property PVModulAuswahl As Modulauswahl
+
+    ' ModPVScout.46.vb (modrest13): no design was found; the project keeps no warning list of its
+    ' own, the caller shows the status message.
+    Public Shared Sub addWarnings()
+    End Sub
+
+    ' ModPVscout.45.vb (modrest13): the chosen load profile as its XML text; empty until set.
+    Public Property LastprofilDaten As String
+
+    ' ModPVscout.58.vb (modrest13): the key the design data are saved under (the project's ID) and
+    ' the result of a complete calculation (Nothing until one was made).
+    Public ReadOnly Property Key As String
+        Get
+            Return ProjektID
+        End Get
+    End Property
+    Public Property BerechnungKomplett As Object
+
+    ' PVscout/ModPVscout.9.vb (modrest13): the bill of materials of direct entry for a roof and
+    ' field is the project's bill of materials of that roof and field.
+    Public Function getDirektEingabeStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
+        Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
+    End Function
+
+    ' GUI/Auslegung/UserAuslegungAlternative.4.vb (ausl13): the design alternatives the project
+    ' holds; set to Nothing once one is adopted.
+    Private m_AuslegungsAlternativen As Object
+    Public Sub setAuslegungsAlternativen(ByVal p_Alternativen As Object)
+        m_AuslegungsAlternativen = p_Alternativen
+    End Sub
+
+    ' GUI/ACAnschlussplan/UserACAnschlussplan.2.vb (ausl13): the planning variant, its name and the
+    ' AC plan it plans; Nothing until a variant is made.
+    Public Class Planungsvariantendaten
+        Public Property Name As String = String.Empty
+        Public Property ACAnschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+    End Class
+    Public Property Planungsvariante As Planungsvariantendaten
+
+    ' ModPVscout.63.vb (modrest13): the references of the roof areas handed to the wizard list,
+    ' each with the roof drawing's tag and window handle.
+    Public Class DachFlächenReferenceItem
+        Public Property Tag As Object
+        Public Property Handle As Object
+        Public Sub New(ByVal p_Tag As Object, ByVal p_Handle As Object)
+            Tag = p_Tag
+            Handle = p_Handle
+        End Sub
+    End Class
+    Public ReadOnly Property Bazreferences As New List(Of DachFlächenReferenceItem)
+
+    ' UserGestellsystemObrotor.2.vb (herst13): the project's postcode with its load region; the
+    ' project holds no postcode data, so the region is 0 until set.
+    Public Class Postleitzahldaten
+        Public Property Region As Integer
+    End Class
+    Public Property Postleitzahl As New Postleitzahldaten
+
+    ' PVscout/BaseGestellsystem/Obrotor.5.vb (herst13): the project's country as culture names, its
+    ' language and region: those of the program's language.
+    Public Class Landdaten
+        Public Property Sprache As String
+        Public Property Region As String
+    End Class
+    Public ReadOnly Property Land As Landdaten
+        Get
+            Dim l_Name As String = Galnelio.Sprache.Sprache.CurrentCultureInfo.Name
+            Return New Landdaten With {.Sprache = l_Name, .Region = l_Name}
+        End Get
+    End Property
+
+    ' GUI/PVSpeicher/UserPVSpeicherAlternativen.3.vb (pvgen13): the project's storage data, whose
+    ' list of storage combinations is the project's (kombinationListeMitAkku).
+    Public Class Kombinationsliste
+        Public Property DataList As List(Of Galnelio.Auslegung.Kombination.Data)
+    End Class
+    Public Class PVDaten
+        Public Property ListKombinationenMitAkku As New Kombinationsliste
+    End Class
+    Public Function getPVData() As PVDaten
+        If m_kombinationListeMitAkku Is Nothing Then m_kombinationListeMitAkku = New Galnelio.Auslegung.Kombination.DataList
+        Dim l_Daten As New PVDaten
+        l_Daten.ListKombinationenMitAkku.DataList = m_kombinationListeMitAkku.getKombinationen()
+        Return l_Daten
+    End Function
+
+    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.4.vb (pvgen13): the currency factor of the prices;
+    ' 1 (the prices' own currency) until set.
+    Public Property waehrung As Decimal = 1D
 
 End Class
