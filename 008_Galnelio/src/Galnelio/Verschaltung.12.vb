@@ -172,13 +172,13 @@ Namespace Galnelio
             Dim anzahlEingangszubehoerfuerModulverteiler As Integer = 0
             If Me.m_ModulverteilerStufe1 IsNot Nothing Then
                 If Me.m_ModulverteilerStufe1.Modulverteilerartikel IsNot Nothing Then
-                    anzahlEingangszubehoerprotSeite = (Me.m_ModulverteilerStufe1.AnzahlKlemmen * Me.m_ModulverteilerStufe1.Modulverteilerartikel.Anzahl_Eingaenge)
+                    anzahlEingangszubehoerprotSeite = (Me.m_ModulverteilerStufe1.AnzahlKlemmen * Me.m_ModulverteilerStufe1.Modulverteilerartikel.anzahlEingaenge)
                 End If
                 anzahl = (anzahl + anzahlEingangszubehoerprotSeite)
             End If
             If Me.m_ModulverteilerStufe2 IsNot Nothing Then
                 If Me.m_ModulverteilerStufe2.Modulverteilerartikel IsNot Nothing Then
-                    anzahlEingangszubehoerfuerModulverteiler = (Me.m_ModulverteilerStufe2.AnzahlKlemmen * Me.m_ModulverteilerStufe2.Modulverteilerartikel.Anzahl_Eingaenge)
+                    anzahlEingangszubehoerfuerModulverteiler = (Me.m_ModulverteilerStufe2.AnzahlKlemmen * Me.m_ModulverteilerStufe2.Modulverteilerartikel.anzahlEingaenge)
                 End If
                 anzahl = (anzahl + anzahlEingangszubehoerfuerModulverteiler)
             End If

@@ -59,14 +59,14 @@ Partial Public Class Verschaltung
 
                 If klemmenMitStrings > 0 Then
                     ' The last argument is the tracker index, which is always 0 here.
-                    verschaltungEinMppt.Anschlussklemmen.AddKlemmbarStrings(vorlage.Wechselrichter.AnzahlStringEingaenge,
+                    verschaltungEinMppt.Anschlussklemmen.setAnschlussklemme(vorlage.Wechselrichter.AnzahlStringEingaenge,
                                                                             eingang,
-                                                                            CType(vorlage.Anschlussklemmen.ToArray(), Object())(0).Klemmentyp,
+                                                                            CType(vorlage.Anschlussklemmen.ToArray(), Object())(0).AnzahlModuleProString,
                                                                             1,
                                                                             0)
                     klemmenMitStrings -= 1
                 Else
-                    verschaltungEinMppt.Anschlussklemmen.AddKlemmbarStrings(vorlage.Wechselrichter.AnzahlStringEingaenge,
+                    verschaltungEinMppt.Anschlussklemmen.setAnschlussklemme(vorlage.Wechselrichter.AnzahlStringEingaenge,
                                                                             eingang,
                                                                             0,
                                                                             0,
@@ -121,14 +121,14 @@ Partial Public Class Verschaltung
                         If p_bgWorker IsNot Nothing Then If CType(p_bgWorker, BackgroundWorker).CancellationPending Then Exit Sub
 
                         If stringsAufMppt > 0 Then
-                            verschaltungMehrereMppt.Anschlussklemmen.AddKlemmbarStrings(vorlage.Wechselrichter.AnzahlStringEingaenge,
+                            verschaltungMehrereMppt.Anschlussklemmen.setAnschlussklemme(vorlage.Wechselrichter.AnzahlStringEingaenge,
                                                                                         index,
-                                                                                        vorlage.Anschlussklemmen(IndexMPP).Klemmentyp,
+                                                                                        vorlage.Anschlussklemmen(IndexMPP).AnzahlModuleProString,
                                                                                         1,
                                                                                         IndexMPP)
                             stringsAufMppt -= 1
                         Else
-                            verschaltungMehrereMppt.Anschlussklemmen.AddKlemmbarStrings(vorlage.Wechselrichter.AnzahlStringEingaenge,
+                            verschaltungMehrereMppt.Anschlussklemmen.setAnschlussklemme(vorlage.Wechselrichter.AnzahlStringEingaenge,
                                                                                         index,
                                                                                         0,
                                                                                         0,

@@ -66,7 +66,7 @@ Partial Public Class Verschaltung
                 ' Throws if Anschlussklemmen is empty, so at least one terminal is required. Each
                 ' terminal entry counts as one string, and all of them are wired under the first
                 ' terminal's Nummer.
-                intKlemmenNummer = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.ToArray()(0).Nummer
+                intKlemmenNummer = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.ToArray()(0).AnzahlModuleProString
                 intAnzahlStrang = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Wechselrichter.AnzahlStrang
 
                 ' Reichen die Eingänge auch mit Y-Steckern nicht aus, ist keine Verschaltung möglich
@@ -198,10 +198,10 @@ Partial Public Class Verschaltung
                             ' Jeder Strang auf einen eigenen Eingang
                             For intEingangCount = 0 To intMaxModulZahlProString(MPPTrackerCount) - 1
                                 If intStrangzahl > 0 Then
-                                    VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).Nummer, 1, MPPTrackerCount)
+                                    VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).AnzahlModuleProString, 1, MPPTrackerCount)
                                     intStrangzahl -= 1
                                 Else
-                                    VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).Nummer, 0, MPPTrackerCount)
+                                    VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).AnzahlModuleProString, 0, MPPTrackerCount)
                                     intStrangzahl = 0
                                 End If
 
@@ -220,11 +220,11 @@ Partial Public Class Verschaltung
                                     If intStrangzahl > 1 Then
                                         ' Example: 5 strings over 3 inputs gives 2, 2 and 1, which
                                         ' adds 2 Y-connectors for this tracker.
-                                        VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).Nummer, 2, MPPTrackerCount)
+                                        VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).AnzahlModuleProString, 2, MPPTrackerCount)
                                         intStrangzahl -= 2
                                         intAnzahlYSteckerYStrang2 += 1
                                     Else
-                                        VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).Nummer, 1, MPPTrackerCount)
+                                        VerschaltungWithVerbindungssytemYStrang2.Anschlussklemmen.SetzeAnschluss(VerschaltungWithVerbindungssytemYStrang2.Wechselrichter.AnzahlStrang, intEingangIndex, CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Item(MPPTrackerCount).AnzahlModuleProString, 1, MPPTrackerCount)
                                         intStrangzahl -= 1
                                     End If
                                 Else

@@ -138,7 +138,7 @@ Partial Public Class Verschaltung
         For Each ak As Anschlussklemme In Me.m_arrAnschlussklemmen
             ' Every terminal is compared against the first one, which always matches itself; one
             ' mismatch is enough to report faulty wiring.
-            If Not ak.getAnschluss = Me.m_arrAnschlussklemmen(0).getAnschluss Then Return False
+            If Not Anschlussklemme.Equals(ak, Me.m_arrAnschlussklemmen(0)) Then Return False
         Next
         Return True
     End Function
@@ -351,13 +351,13 @@ Partial Public Class Verschaltung
     Public ReadOnly Property sindYSteckereVorhanden() As Boolean
         Get
             ' A Y-connector stage with zero connectors per line counts as absent.
-            If YSteckerStufe Is Nothing OrElse YSteckerStufe.AnzahlYSteckerProLeitung = 0 Then
+            If YSteckerStufe Is Nothing OrElse YSteckerStufe.Anzahl = 0 Then
                 Return False
             End If
             ' True only when the stage has both a following and a preceding connection; either one
             ' missing gives False.
-            If YSteckerStufe.nachfolgenderAnschluss Is Nothing Then Return False
-            If Not YSteckerStufe.vorherigerAnschluss Is Nothing Then Return True
+            If YSteckerStufe.YSteckerStecker Is Nothing Then Return False
+            If Not YSteckerStufe.YSteckerBuchse Is Nothing Then Return True
             Return False
         End Get
     End Property

@@ -101,7 +101,7 @@ Partial Public Class Verschaltung
                         If strangzahlProModulverteiler * i * Me.PVModul.Impp_A > 10 And Me.Strang.IsGespiegelteAnschlussklemmenverteilung Then
                             gespiegelt = True
                         End If
-                        Dim geeigneterModulverteiler As Galnelio.Artikel.Modulverteiler = CType(ModPVscout.getGeeignetenModulverteiler(CInt(strangzahlProModulverteiler), gespiegelt, False), Galnelio.Artikel.Modulverteiler)
+                        Dim geeigneterModulverteiler As Galnelio.Artikel.Modulverteiler = CType(ModPVscout.getModulverteilermitMinAnzEingaenge(CInt(strangzahlProModulverteiler)), Galnelio.Artikel.Modulverteiler)
                         If geeigneterModulverteiler IsNot Nothing _
                             AndAlso (geeigneterModulverteiler.EingangstromMax >= CDbl(Me.PVModul.getIsc_A(ModPVscout.getMaxTemperaturModul_grad(), 1000D, False) * strangzahlProModulverteiler) _
                             And geeigneterModulverteiler.EingangsspannungMax >= CDbl(Me.PVModul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad(), 1000D, False) * p_anzPVModuleProString)) Then
@@ -151,7 +151,7 @@ Partial Public Class Verschaltung
                                         Me.Freischalterliste = New Galnelio.Stufe.Freischalter(DCFreischalter, 1)
                                     Else
                                         'beim nächsten ModulverteilerDurchgang dann weiterpacken in die Liste
-                                        Me.Freischalterliste.Freischalter.Add(DCFreischalter.Kopie)
+                                        Me.Freischalterliste.Weitere.Add(DCFreischalter.Kopie)
                                         Me.Freischalterliste.addAnzahl(1)
                                     End If
 
@@ -259,7 +259,7 @@ Partial Public Class Verschaltung
                             Me.Freischalterliste = New Galnelio.Stufe.Freischalter(freischalter, 1)
                         Else
                             'nachpacken wenn die Liste schon vorhanden ist
-                            Me.Freischalterliste.Freischalter.Add(freischalter.Kopie)
+                            Me.Freischalterliste.Weitere.Add(freischalter.Kopie)
                             Me.Freischalterliste.addAnzahl(1)
                         End If
 
@@ -337,7 +337,7 @@ Partial Public Class Verschaltung
             ElseIf p_MPPTrackerIndex < 0 Then
                 ReturnValue = 0
             Else
-                ReturnValue = CType(Me.Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker(p_MPPTrackerIndex).PVGenerator.Count
+                ReturnValue = CType(Me.Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker(p_MPPTrackerIndex).AnzahlAnschlussklemmen
             End If
         Catch ex As Exception
             ReturnValue = 0

@@ -10,6 +10,7 @@ Namespace Galnelio.Typ
         CIGS
         CDTE
         CDTECDS
+        AUK
     End Enum
 
 End Namespace

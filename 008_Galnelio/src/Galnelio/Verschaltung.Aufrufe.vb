@@ -1,0 +1,191 @@
+Namespace Galnelio.Stufe
+
+    Partial Public Class Modulverteiler
+
+        ' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.12.vb): die Anschlussklemmen des
+        ' Verteilers, die die Verschaltung durchläuft und zählt.
+        Private ReadOnly m_Klemmen As New List(Of Global.Datentypen.Anschlussklemme)
+
+        Public ReadOnly Property Klemmen As List(Of Global.Datentypen.Anschlussklemme)
+            Get
+                Return m_Klemmen
+            End Get
+        End Property
+
+        Public ReadOnly Property AnzahlKlemmen As Integer
+            Get
+                Return m_Klemmen.Count
+            End Get
+        End Property
+
+        Public ReadOnly Property Anzahl_Klemmen As Integer
+            Get
+                Return m_Klemmen.Count
+            End Get
+        End Property
+
+    End Class
+
+    Partial Public Class Freischalter
+
+        ' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): die weiteren gleichen
+        ' Freischalter, die die Verschaltung je Modulverteiler der Stufe hinzufügt.
+        Private ReadOnly m_Weitere As New List(Of Global.PVscout.Artikel.Freischalter)
+
+        Public ReadOnly Property Weitere As List(Of Global.PVscout.Artikel.Freischalter)
+            Get
+                Return m_Weitere
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
+
+Namespace PVscout.Artikel
+
+    Partial Public Class Freischalter
+
+        ' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): Merkmale des Freischalters,
+        ' die die Auswahl prüft; gesetzt von den Daten, sonst False.
+        Public Property IstZentralerFreischalter As Boolean
+        Public Property IstSR_Filteranlage As Boolean
+
+        ''' <summary>Die Abzweigstecker und -buchsen, die zum Freischalter gehören.</summary>
+        Public ReadOnly Property Verbindungen As New Global.Galnelio.Auslegung.Verbindungsliste
+
+        ''' <summary>Höchster Eingangsstrom (der Gesamtstrom des Freischalters).</summary>
+        Public ReadOnly Property EingangsstromMax As Double
+            Get
+                Return CDbl(ImaxGesamt_A)
+            End Get
+        End Property
+
+        ''' <summary>Höchste Eingangsspannung (die DC-Spannung des Freischalters).</summary>
+        Public ReadOnly Property EingangsspannungMax As Double
+            Get
+                Return CDbl(UdcMax_V)
+            End Get
+        End Property
+
+        ''' <summary>Eine Kopie des Freischalters.</summary>
+        Public ReadOnly Property Kopie As Freischalter
+            Get
+                Return CType(Me.Copy(), Freischalter)
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Auslegung
+
+    ''' <summary>
+    ''' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): Verbindungen eines Artikels,
+    ''' nach Steckertyp abzufragen.
+    ''' </summary>
+    Public Class Verbindungsliste
+        Inherits List(Of Galnelio.Artikel.Verbindung)
+
+        ''' <summary>Die erste Verbindung des Steckertyps, sonst Nothing.</summary>
+        Public Function getVerbindung(ByVal p_Steckertyp As Galnelio.Typ.Stecker) As Galnelio.Artikel.Verbindung
+            For Each v As Galnelio.Artikel.Verbindung In Me
+                If v IsNot Nothing AndAlso v.Steckertyp = p_Steckertyp Then Return v
+            Next
+            Return Nothing
+        End Function
+
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Artikel
+
+    Partial Public Class Modulverteiler
+
+        ''' <summary>Höchster Eingangsstrom des Verteilers (sein MaxI).</summary>
+        Public ReadOnly Property EingangstromMax As Double
+            Get
+                ' MaxI steht in A mal 1000 (die Einheit der Verteilersuche).
+                Return MaxI / 1000
+            End Get
+        End Property
+
+        ' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): höchste Eingangsspannung
+        ' des Verteilers; 0, bis die Daten sie setzen.
+        Public Property EingangsspannungMax As Double
+
+    End Class
+
+End Namespace
+
+Namespace Galnelio
+
+    Partial Public Class Verschaltung
+
+        ''' <summary>
+        ''' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): Angaben zum Strang der
+        ''' Verschaltung; gesetzt von der Auslegung, sonst wie .NET sie vorgibt.
+        ''' </summary>
+        Public Class StrangDaten
+            Public Property IsGespiegelteAnschlussklemmenverteilung As Boolean
+            Public Property ModulAnzahl As Integer
+        End Class
+
+        Private ReadOnly m_Strang As New StrangDaten
+
+        Public ReadOnly Property Strang As StrangDaten
+            Get
+                Return m_Strang
+            End Get
+        End Property
+
+        ''' <summary>Anzahl der String-Eingänge am MPP-Tracker p_Index des Wechselrichters (0 ohne ihn).</summary>
+        Friend Shared Function AnzahlStringsBeiMPPT(ByVal p_Wechselrichter As Object, ByVal p_Index As Integer) As Integer
+            Dim wr As Galnelio.[Interface].Elektrik.IWechselrichter = TryCast(p_Wechselrichter, Galnelio.[Interface].Elektrik.IWechselrichter)
+            If wr Is Nothing OrElse wr.ListMPPTracker Is Nothing Then Return 0
+            If p_Index < 0 OrElse p_Index >= wr.ListMPPTracker.Count OrElse wr.ListMPPTracker(p_Index) Is Nothing Then Return 0
+            Return wr.ListMPPTracker(p_Index).MaxAnzahlStrings
+        End Function
+
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Artikel
+
+    Partial Public Class PVModul
+
+        ''' <summary>Das Zellenmaterial des Moduls (Galnelio/Verschaltung.11.vb fragt es so ab).</summary>
+        Public ReadOnly Property d_Zellenmaterial As Galnelio.Typ.Zellenmaterial
+            Get
+                Return Zellenmaterial
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Wirkungsgrad des Moduls als Anteil, wo er sich nicht aus Strom, Spannung und Fläche
+        ''' rechnen lässt: der bei STC (Galnelio/Verschaltung.10.vb).
+        ''' </summary>
+        Public Function calcWirkungsgrad(ByVal p_Temperatur As Decimal, ByVal p_EinstrahlungsKlasse As Decimal) As Decimal
+            Return ETA_STC_absolut
+        End Function
+
+    End Class
+
+End Namespace
+
+Namespace Galnelio.Typ
+
+    Public Module ZellenmaterialErweiterung
+
+        ''' <summary>True, wenn das Zellenmaterial der gefragte Typ ist.</summary>
+        <System.Runtime.CompilerServices.Extension()>
+        Public Function BeinhaltetZellenmaterialTyp(ByVal p_Material As Zellenmaterial, ByVal p_Typ As Zellenmaterial) As Boolean
+            Return p_Material = p_Typ
+        End Function
+
+    End Module
+
+End Namespace
