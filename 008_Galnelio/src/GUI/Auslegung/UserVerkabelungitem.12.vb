@@ -127,10 +127,10 @@ Partial Public Class UserVerkabelungitem
     Private Sub openVerkabelungMV1bisPV_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.Default
         PictureBox3.BackColor = m_Color
-        markiereVerbindungMV1(False, m_Color)
+        faerbeMV1(False, m_Color)
         Me.openVerkabelungMV1bisPV.BackColor = m_Color
-        markiereVerbindungPV(False, m_Color)
-        markiereVerbindungYStecker(False, m_Color)
+        faerbePVModule(m_Color)
+        faerbeYStecker(False, m_Color)
     End Sub
 
     Private Sub openVerkabelungMV1bisYStecker_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
