@@ -204,11 +204,11 @@ Partial Public Class UserAuslegung
 
                 ' The selected combination is written into the project before the list is redrawn.
                 RaiseEvent schreibeKombinationInProjekt(Me, Me.m_KombinationsList(Me.m_index))
-                Me.aktualisiereKombinationsliste()
+                Me.zeichneDieGeschriebenenWerte()
 
             Else
                 Me.m_KombinationsList = p_kombination
-                Me.aktualisiereKombinationsliste()
+                Me.zeichneDieGeschriebenenWerte()
             End If
 
             ' Wenn Fronius dominiert: Strommeter-Warnung

@@ -29,7 +29,7 @@ Partial Public Class UserAuslegung
 
         ' Without battery design available the full battery layout is never shown, whatever the
         ' caller asks for.
-        If Not AkkuAuslegungVerfuegbar() Then p_Visible = False
+        If Not ModPVscout.istSpeicherLizenziert() Then p_Visible = False
 
         ' Layout is suspended on all three containers so the many size and position changes below
         ' cause one layout pass instead of one per change.
@@ -77,7 +77,7 @@ Partial Public Class UserAuslegung
         ' selected combination has no battery design or no battery licence exists.
         If m_KombinationsList IsNot Nothing Then
             If m_KombinationsList(m_index) IsNot Nothing Then
-                If m_KombinationsList(m_index).AkkuAuslegung Is Nothing OrElse Not AkkuLizenzVorhanden() Then
+                If m_KombinationsList(m_index).AkkuAuslegung Is Nothing OrElse Not ModPVscout.istSpeicherLizenziert() Then
                     Me.labAnzahlModule.Visible = False
                     Me.labAnzahlWR.Visible = False
                     Me.panAkkuErgebniss.Top = 110
@@ -98,7 +98,7 @@ Partial Public Class UserAuslegung
                     Me.labAkkuIntegriert.Enabled = False
                     Me.labGesamtertrag.Enabled = False
                     Me.labAkkuGroesse.Enabled = False
-                    If AkkuLizenzVorhanden() Then
+                    If ModPVscout.istSpeicherLizenziert() Then
                         Me.btnHelp.Visible = True
                         Me.labAnzahlWR.Visible = True
                         Me.btnHelp.Top = 0

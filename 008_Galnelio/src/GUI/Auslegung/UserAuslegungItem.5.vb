@@ -132,7 +132,7 @@ Partial Public Class UserAuslegungItem
         ueberschrift(5) = " : "
         ueberschrift(6) = p_Wechselrichter.Typ
         ' An empty string keeps the later slot positions unchanged when no storage is set.
-        ueberschrift(7) = If(Not m_Speicher Is Nothing, vbNewLine & Sprache.getText("Speicher") & " : " & m_Speicher.getVersichtName, "")
+        ueberschrift(7) = If(Not m_Speicher Is Nothing, vbNewLine & Sprache.getText("Speicher") & " : " & m_Speicher.getName, "")
         ueberschrift(8) = vbNewLine
 
         ueberschrift(9) = Sprache.getText("Nennleistung AC")

@@ -31,6 +31,15 @@ Namespace Galnelio.Auslegung.Anschlussklemme
         ''' Spannungsabfall und Wirkwiderstand der Leitung an der Klemme, wie die Spannungsfall-Rechnung
         ''' der Verkabelung (ModPVscout.54) sie liest; 0, solange sie keiner setzt.
         ''' </summary>
+        ' Geschrieben nach den Aufrufern (GUI/Auslegung/UserAuslegungItem.15.vb): der Tooltiptext
+        ' der Klemme, den die Auslegung setzt.
+        Public Property ToolTippText As String = String.Empty
+
+        ''' <summary>Die Belegung der Klemme als Text: Stränge x Module je Strang (z. B. "2 x 12").</summary>
+        Public Function getBeschreibung() As String
+            Return AnzStrings.ToString() & " x " & AnzModuleProString.ToString()
+        End Function
+
         Public Property Spannungsabfall As Decimal
         Public Property Wirkwiederstand As Decimal
 

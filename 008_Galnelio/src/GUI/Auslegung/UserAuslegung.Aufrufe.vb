@@ -1,0 +1,197 @@
+Namespace GUI.Auslegung
+Partial Public Class UserAuslegung
+
+    ' Geschrieben nach den Aufrufern (UserAuslegung.2-5.vb): die Teilbereiche der Seite (Kopf,
+    ' Filter, Navigation des Filters, Inhalt, Kombikonfiguration, Nebenrechnung des Ertrags), die die
+    ' Seite ein- und ausschaltet. Für sie gibt es keinen Designer: sie sind angelegt, aber nicht auf
+    ' die Seite gesetzt.
+
+    ''' <summary>Ein Teilbereich der Seite, den die Seite ein- und ausblendet.</summary>
+    Public Class TeilBereich
+        Inherits Galnelio.Controls.Panel
+
+        Public Sub setEnable(ByVal p_Enable As Boolean)
+            Me.Enabled = p_Enable
+        End Sub
+
+        Public Sub setVisible(ByVal p_Visible As Boolean)
+            Me.Visible = p_Visible
+        End Sub
+    End Class
+
+    Friend WithEvents panelKopf As New TeilBereich With {.Name = "panelKopf"}
+    Friend WithEvents panelFilter As New TeilBereich With {.Name = "panelFilter"}
+    Friend WithEvents panelFilterNavigation As New TeilBereich With {.Name = "panelFilterNavigation"}
+    Friend WithEvents panelInhalt As New TeilBereich With {.Name = "panelInhalt"}
+    Friend WithEvents Auslegung_OberflaecheKombikonfiguration As New TeilBereich With {.Name = "Auslegung_OberflaecheKombikonfiguration"}
+    Friend WithEvents FinalstatusEnergieertragNebenrechnung As New TeilBereich With {.Name = "FinalstatusEnergieertragNebenrechnung"}
+
+    ''' <summary>Schaltet den Kopf der Seite ein oder aus.</summary>
+    Public Sub setEnable(ByVal p_Enable As Boolean)
+        Me.panelKopf.setEnable(p_Enable)
+    End Sub
+
+    ''' <summary>
+    ''' True, wenn mehr als die Hälfte der Verschaltungen der Kombination einen Wechselrichter des
+    ''' Herstellers Fronius hat (dann gilt die Strommeter-Warnung).
+    ''' </summary>
+    Private Function FroniusWRDominiert(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
+        If p_Kombination Is Nothing Then Return False
+        Dim verschaltungen As List(Of Galnelio.Auslegung.Verschaltung) = p_Kombination.getVerschaltungen(False)
+        If verschaltungen Is Nothing OrElse verschaltungen.Count = 0 Then Return False
+        Dim anzahl As Integer = 0
+        For Each v As Galnelio.Auslegung.Verschaltung In verschaltungen
+            If v IsNot Nothing AndAlso v.getHersteller() IsNot Nothing AndAlso v.getHersteller().IndexOf("Fronius", StringComparison.OrdinalIgnoreCase) >= 0 Then anzahl += 1
+        Next
+        Return anzahl * 2 > verschaltungen.Count
+    End Function
+
+    ''' <summary>Die Wirtschaftlichkeit nach EEG ist für die gewählte Kombination zu zeigen.</summary>
+    Public Property WirtschaftlichkeitEeg As Boolean
+    ''' <summary>Die Kombination ist EEG-konform (und ob das bestätigt ist).</summary>
+    Public Property WirtschaftlichkeitEegKonform As Boolean
+    Public Property WirtschaftlichkeitEegKonformBestaetigt As Boolean
+
+    Private Sub setWirtschaftlichkeitEeg(ByVal p_Anzeigen As Boolean)
+        Me.WirtschaftlichkeitEeg = p_Anzeigen
+    End Sub
+
+    Private Sub setWirtschaftlichkeitEegKonform(ByVal p_Konform As Boolean, ByVal p_Bestaetigt As Boolean)
+        Me.WirtschaftlichkeitEegKonform = p_Konform
+        Me.WirtschaftlichkeitEegKonformBestaetigt = p_Bestaetigt
+    End Sub
+
+    ''' <summary>Schreibt die Meldung in den Statusmonitor; die Prüfungen danach melden sie als erledigt.</summary>
+    Private Sub writeDatenInTextboxes(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Me.showStatusMonitorObjekt(p_Meldung)
+    End Sub
+
+    ''' <summary>Meldet die Meldung als erledigt: sie verschwindet aus dem Statusmonitor.</summary>
+    Private Sub writeInTextBox_ok(ByVal p_Meldung As Galnelio.Controls.StatusMonitor.Objekt)
+        Me.hideStatusMonitorObjekt(p_Meldung)
+    End Sub
+
+    ''' <summary>
+    ''' Die Prüfung der kleinsten MPP-Spannung besteht, wenn die Strangspannung bei der höchsten
+    ''' Modultemperatur die kleinste MPP-Spannung des Wechselrichters (bei Uac max. mit True, bei
+    ''' Uac nenn mit False) an keinem MPP-Tracker (p_MPPT = -1: an allen) unterschreitet.
+    ''' </summary>
+    Private Function ByMinMaxUmppPruefung(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_beiUacMax As Boolean, ByVal p_MPPT As Integer) As Boolean
+        If p_Verschaltung Is Nothing Then Return False
+        Return Not p_Verschaltung.isUmppMinUnterschritten(p_beiUacMax, p_MPPT)
+    End Function
+
+    ''' <summary>Der erste Modulverteiler der Verschaltung (Nothing ohne ihn).</summary>
+    Private Function isDCFZaehlerleistungVorhanden(ByVal p_Stufe As Galnelio.Auslegung.Stufe.Base) As Boolean
+        Return p_Stufe IsNot Nothing AndAlso p_Stufe.Anzahl > 0
+    End Function
+
+    ''' <summary>True, wenn der Wechselrichter einen DC-Freischalter hat.</summary>
+    Private Function isVorhandenDCFZaehlerLeistung(ByVal p_Wechselrichter As Galnelio.Artikel.Wechselrichter) As Boolean
+        Return p_Wechselrichter IsNot Nothing AndAlso p_Wechselrichter.HatFreischalter
+    End Function
+
+    ''' <summary>Macht die Liste in p_Panel rollbar.</summary>
+    Private Sub Any_Panel_scrollen_ButtonSetzen(ByVal p_Panel As System.Windows.Forms.Control)
+        Dim rollbar As System.Windows.Forms.ScrollableControl = TryCast(p_Panel, System.Windows.Forms.ScrollableControl)
+        If rollbar IsNot Nothing Then rollbar.AutoScroll = True
+    End Sub
+
+    Private Sub Tabpage_Auslegung_scroll_button(ByVal p_Panel As System.Windows.Forms.Control)
+        Any_Panel_scrollen_ButtonSetzen(p_Panel)
+    End Sub
+
+    ''' <summary>Das Fenster, in dem die Seite steht (die Seite selbst, wenn sie in keinem steht).</summary>
+    Private Function GetUserMainFrame(ByVal p_Control As System.Windows.Forms.Control) As System.Windows.Forms.Control
+        Dim fenster As System.Windows.Forms.Form = p_Control.FindForm()
+        If fenster Is Nothing Then Return p_Control
+        Return fenster
+    End Function
+
+    ''' <summary>Zeichnet p_Control neu.</summary>
+    Private Sub SetNewGuiPaintSub(ByVal p_Control As System.Windows.Forms.Control)
+        If p_Control IsNot Nothing Then p_Control.Refresh()
+    End Sub
+
+    ''' <summary>Bildname des Quicktips der Hilfe (Schlüssel mit seinem eigenen Namen).</summary>
+    Private Const TXT_QUICKTIP_QUESTION As String = "TXT_QUICKTIP_QUESTION"
+
+    ''' <summary>Kleinste Albedo-Dämpfung der Module: 1 (ungedämpft), wie der Nachbaraufruf sie übergibt.</summary>
+    Public Property AlbedoModul As Double = 1
+
+    Private Function getAlbedoModul() As Double
+        Return AlbedoModul
+    End Function
+
+    ''' <summary>Die Autarkie ist nur mit Verbrauchsdaten (einem Objekt mit Lastgang) zu zeigen.</summary>
+    Private ReadOnly Property hasObjekt As Boolean
+        Get
+            Return ModPVscout.istLastgangBerechnungAktiv()
+        End Get
+    End Property
+
+    ''' <summary>Setzt die Texte der Seite in der eingestellten Sprache.</summary>
+    Private Shared Sub setLanguage_UserAuslegung(ByVal p_Seite As UserAuslegung)
+        Language.setControlTexts(p_Seite)
+    End Sub
+
+End Class
+
+    ''' <summary>Meldungen der Seiten der Auslegung zu abgefangenen Fehlern.</summary>
+    Friend Module Messaging
+        ''' <summary>Schlüssel der Meldung eines nicht weiter behandelten Fehlers (mit seinem eigenen Namen).</summary>
+        Public Const NO_CATCH_EXP_01 As String = "NO_CATCH_EXP_01"
+
+        Public Sub ShowHandledException(ByVal p_Schluessel As String, ByVal p_Exception As Exception)
+            System.Windows.Forms.MessageBox.Show(p_Exception.Message, p_Schluessel)
+        End Sub
+    End Module
+
+    ''' <summary>Die Texte der Seiten nach ihrem Schlüssel.</summary>
+    Friend Module LanguageManager
+        Public Function GetString(ByVal p_Schluessel As String) As String
+            Return Galnelio.Sprache.Texte.getText(p_Schluessel)
+        End Function
+    End Module
+
+End Namespace
+
+Namespace Galnelio.Auslegung
+
+    Partial Public Class Verschaltung
+
+        ''' <summary>
+        ''' Geschrieben nach den Aufrufern (GUI/Auslegung/UserAuslegung.2.vb): True, wenn die
+        ''' Strangspannung bei der höchsten Modultemperatur an einem MPP-Tracker (p_MPPT = -1: an
+        ''' irgendeinem) unter der kleinsten MPP-Spannung des Wechselrichters liegt (bei Uac max.
+        ''' mit p_beiUacMax, sonst bei Uac nenn). Ohne Wechselrichter oder Modul False.
+        ''' </summary>
+        Public Function isUmppMinUnterschritten(ByVal p_beiUacMax As Boolean, ByVal p_MPPT As Integer) As Boolean
+            Dim wr As Global.PVscout.Artikel.Wechselrichter = Me.Wechselrichter
+            If wr Is Nothing OrElse wr.ListMPPTracker Is Nothing Then Return False
+            Dim umppMin As Decimal = If(p_beiUacMax, wr.UmppMinbeiUacMax_V, wr.UmppMinbeiUacNenn_V)
+            If umppMin <= 0 Then Return False
+            Dim tMax As Decimal = Global.ModPVscout.getMaxTemperaturModul_grad()
+            For mppt As Integer = 0 To wr.ListMPPTracker.Count - 1
+                If p_MPPT >= 0 AndAlso mppt <> p_MPPT Then Continue For
+                Dim modul As Galnelio.Artikel.PVModul = Me.getPVModulAnMPPT(mppt)
+                Dim anzahl As Integer = Me.getModuleProStringAmMPPT(mppt)
+                If modul Is Nothing OrElse anzahl <= 0 Then Continue For
+                If modul.getUmpp_V(tMax, 1000D, False) * anzahl < umppMin Then Return True
+            Next
+            Return False
+        End Function
+
+        ''' <summary>Der erste Modulverteiler (die Zeile zeichnet ihn, wenn er da ist).</summary>
+        Public Function getHaveFeederMeter() As Galnelio.Auslegung.Stufe.Modulverteiler
+            Return MV1
+        End Function
+
+        ''' <summary>Der zweite Modulverteiler.</summary>
+        Public Function getHaveConsumerMeter() As Galnelio.Auslegung.Stufe.Modulverteiler
+            Return MV2
+        End Function
+
+    End Class
+
+End Namespace

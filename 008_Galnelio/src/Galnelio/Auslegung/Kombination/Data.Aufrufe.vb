@@ -1,0 +1,55 @@
+Namespace Galnelio.Auslegung.Kombination
+
+    Partial Public Class Data
+
+        ' Geschrieben nach den Aufrufern (GUI/Auslegung/UserAuslegung.3.vb): Beschreibung und
+        ' Kennwerte der Kombination, aus ihren Verschaltungen gerechnet.
+
+        ''' <summary>Die Beschreibung der Kombination: je Verschaltung ihr Listentext in einer Zeile.</summary>
+        Public Function toBeschreibungGalnelio() As String
+            Dim zeilen As New List(Of String)
+            Dim verschaltungen As List(Of Verschaltung) = getVerschaltungen(False)
+            If verschaltungen Is Nothing Then Return String.Empty
+            For Each v As Verschaltung In verschaltungen
+                If v IsNot Nothing Then zeilen.Add(v.getLVText())
+            Next
+            Return String.Join(vbNewLine, zeilen)
+        End Function
+
+        ''' <summary>Die Beschriftung des Beschreibungsknopfes (die Beschreibung der Kombination).</summary>
+        Public ReadOnly Property BeschreibungSolarScoutBtn As String
+            Get
+                Return toBeschreibungGalnelio()
+            End Get
+        End Property
+
+        ''' <summary>Die einspeisbare Leistung in W: die größte AC-Leistung der Wechselrichter.</summary>
+        Public Function KwpAnspeisbar(ByVal p_gruppiert As Boolean) As Double
+            Return getGesamtACMaxLeistung_W(p_gruppiert)
+        End Function
+
+        ''' <summary>
+        ''' Der Anteil der verschalteten Module an den Modulen der Dächer in Prozent, als Text
+        ''' (p_Einheit angehängt); 0 ohne Module auf den Dächern.
+        ''' </summary>
+        Public Function getModulAnzahlVerteilung(ByVal p_Daecher As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo), ByVal p_Einheit As String) As String
+            Dim aufDaechern As Integer = 0
+            If p_Daecher IsNot Nothing Then
+                For Each dach As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo In p_Daecher
+                    If dach IsNot Nothing Then aufDaechern += dach.AnzahlModule
+                Next
+            End If
+            If aufDaechern = 0 Then Return "0" & p_Einheit
+            Return Math.Round(100D * getAnzahlPVModule(False) / aufDaechern).ToString() & p_Einheit
+        End Function
+
+        ''' <summary>Der Hinweis zur Wechselrichteranzahl: die Zahl der Wechselrichter der Kombination.</summary>
+        Public ReadOnly Property getHinweisWechselrichteranzahl As String
+            Get
+                Return getAnzahlWechselrichter().ToString()
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
