@@ -12,4 +12,9 @@ Public NotInheritable Class cBase
 
     End Class
 
+    ''' <summary>Zahlenformate des Wechselrichterfilters (Leistungen mit zwei Nachkommastellen).</summary>
+    Public NotInheritable Class ZV
+        Public Const FORMATPRICE As String = "0.00"
+    End Class
+
 End Class

@@ -116,6 +116,9 @@ Partial Public Class UserAuslegung
     ''' <summary>Bildname des Quicktips der Hilfe (Schlüssel mit seinem eigenen Namen).</summary>
     Private Const TXT_QUICKTIP_QUESTION As String = "TXT_QUICKTIP_QUESTION"
 
+    ''' <summary>Schlüssel der Meldung eines nicht weiter behandelten Fehlers (mit seinem eigenen Namen).</summary>
+    Private Const NO_CATCH_EXP_01 As String = "NO_CATCH_EXP_01"
+
     ''' <summary>Kleinste Albedo-Dämpfung der Module: 1 (ungedämpft), wie der Nachbaraufruf sie übergibt.</summary>
     Public Property AlbedoModul As Double = 1
 
@@ -138,21 +141,20 @@ Partial Public Class UserAuslegung
 End Class
 
     ''' <summary>Meldungen der Seiten der Auslegung zu abgefangenen Fehlern.</summary>
-    Friend Module Messaging
-        ''' <summary>Schlüssel der Meldung eines nicht weiter behandelten Fehlers (mit seinem eigenen Namen).</summary>
-        Public Const NO_CATCH_EXP_01 As String = "NO_CATCH_EXP_01"
+    Friend NotInheritable Class Messaging
 
-        Public Sub ShowHandledException(ByVal p_Schluessel As String, ByVal p_Exception As Exception)
+
+        Public Shared Sub ShowHandledException(ByVal p_Schluessel As String, ByVal p_Exception As Exception)
             System.Windows.Forms.MessageBox.Show(p_Exception.Message, p_Schluessel)
         End Sub
-    End Module
+    End Class
 
     ''' <summary>Die Texte der Seiten nach ihrem Schlüssel.</summary>
-    Friend Module LanguageManager
-        Public Function GetString(ByVal p_Schluessel As String) As String
+    Friend NotInheritable Class LanguageManager
+        Public Shared Function GetString(ByVal p_Schluessel As String) As String
             Return Galnelio.Sprache.Texte.getText(p_Schluessel)
         End Function
-    End Module
+    End Class
 
 End Namespace
 

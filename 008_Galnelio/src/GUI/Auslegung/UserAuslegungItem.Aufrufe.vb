@@ -35,10 +35,10 @@ Partial Public Class UserAuslegungItem
 End Class
 
     ''' <summary>Zahlen der Zeile als Text.</summary>
-    Friend Module NUMBERFORMAT
-        Public Function FormatString(ByVal p_Wert As Object) As String
+    Friend NotInheritable Class NUMBERFORMAT
+        Public Shared Function FormatString(ByVal p_Wert As Object) As String
             Return CStr(p_Wert)
         End Function
-    End Module
+    End Class
 
 End Namespace

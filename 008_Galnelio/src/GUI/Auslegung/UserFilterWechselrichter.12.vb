@@ -89,12 +89,12 @@ Partial Public Class UserFilterWechselrichter
             ' UNBEKANNT triggers the same warning as TRAFOLOS. The combo value is read again on
             ' every iteration, but it cannot change during the loop.
             If (Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.TRAFOLOS OrElse Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe(i).Modul.Zellentyp = Typ.Zellen.DUENNFILM Then
-                Controls.StatusMonitor.addStatus(GUIHelper.getForm(), Me, status)
+                Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, status)
                 Exit For
             Else
                 ' Removing the warning for each non-matching roof does no harm if a later roof
                 ' matches, because that roof adds it back and ends the loop.
-                Controls.StatusMonitor.removeStatus(GUIHelper.getForm(), Me, status)
+                Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, status)
             End If
         Next
     End Sub

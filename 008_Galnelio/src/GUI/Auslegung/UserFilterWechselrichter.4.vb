@@ -14,7 +14,7 @@ Partial Public Class UserFilterWechselrichter
         ' When the current rule is UEBERDIMENSIONIERUNG, the change is allowed only for order
         ' number 143, position 160 and ErlaubtEigenverbrauch set. Each mismatch returns False
         ' right away.
-        If Me.m_LabelEinspeiseregelung.getEinspeiseregelung = Galnelio.Typ.Einspeiseregelung.UEBERDIMENSIONIERUNG Then
+        If Me.getEinspeiseregelung = Galnelio.Typ.Einspeiseregelung.UEBERDIMENSIONIERUNG Then
             If g_projekt.Auftragsnummer <> 143 Then
                 Return False
             End If
@@ -87,7 +87,7 @@ Partial Public Class UserFilterWechselrichter
         End With
 
         ' Rows are filled only after all columns exist.
-        Me.listviewAktualisieren()
+        Me.filtern()
     End Sub
 
     ''' <summary>

@@ -15,7 +15,7 @@ Partial Public Class UserFilterWechselrichter
             Return
         End If
 
-        initFilterParameters()
+        initFilterParametersInFilter()
 
         Dim filterWechselrichter As Galnelio.PVGenerator.FilterWechselrichter = Nothing
         Dim lstGewaehlteWechselrichterArtikelnummern As List(Of String) = Nothing
@@ -83,7 +83,7 @@ Partial Public Class UserFilterWechselrichter
         pnlFilterParameter.Visible = True
         pnlWechselrichterAuswahl.Visible = True
 
-        Dim gesamtleistung As Double = ModPVscout.getGesamtleistung()
+        Dim gesamtleistung As Double = getAnlagenleistung()
         ' Hide both notices first so a notice from an earlier activation does not linger after the
         ' plant power or location changes.
         Navigator.hideMessage(Me, msg_objZubehoerVonWRHerstellerBenoetigtVereinfacht)

@@ -35,18 +35,18 @@ Partial Public Class UserVerkabelungitem
 End Class
 
     ''' <summary>Verborgene Texte der Zeile (SRM.getString(n)); wie alle verborgenen Texte ohne Entschlüsselung.</summary>
-    Friend Module SRM
-        Public Function getString(ByVal p_Nummer As Integer) As String
+    Friend NotInheritable Class SRM
+        Public Shared Function getString(ByVal p_Nummer As Integer) As String
             Return CStr(p_Nummer)
         End Function
-    End Module
+    End Class
 
     ''' <summary>Meldet einen Fehler der Oberfläche, wie die übrigen Catch-Blöcke, auf der Konsole.</summary>
-    Friend Module ExceptionHandling
-        Public Sub externeExceptionBehandeln(ByVal p_Titel As String, ByVal p_Meldung As String, ByVal p_StackTrace As String)
+    Friend NotInheritable Class ExceptionHandling
+        Public Shared Sub externeExceptionBehandeln(ByVal p_Titel As String, ByVal p_Meldung As String, ByVal p_StackTrace As String)
             Console.WriteLine(p_Titel & ": " & p_Meldung & p_StackTrace)
         End Sub
-    End Module
+    End Class
 
     ''' <summary>Bezeichnung und Länge von Kabel und Strecke, wie die Verkabelungszeile sie liest.</summary>
     Friend Module KabelErweiterung
