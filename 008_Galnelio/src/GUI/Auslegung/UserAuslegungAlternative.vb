@@ -36,7 +36,7 @@ Partial Public Class UserAuslegungAlternative
         End If
 
         ' Raised last so the host writes project values after the columns and controls are set up.
-        RaiseEvent schreibeProjektWerteAufDieGui(Me, New schreibeWerte(AddressOf schreibeWerteAufGui))
+        RaiseEvent schreibeProjektWerteAufDieGui(Me, New UserAuslegung.schreibeWerte(AddressOf schreibeWerteAufGui))
 
 
     End Sub
