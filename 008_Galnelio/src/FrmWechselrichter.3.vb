@@ -14,13 +14,13 @@ Partial Public Class FrmWechselrichter
             .Margin = New System.Windows.Forms.Padding(20, 5, 20, 0)
             .MultiSelect = False
             .Name = r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(73172)
-            .SortDir = SortDirection.Ascending
+            .Sorting = SortOrder.Ascending
             .SortCol = 0
             .GridLines = True
             .HeaderStyle = ColumnHeaderStyle.Clickable
             .LabelEdit = False
             .View = System.Windows.Forms.View.Details
-            .Font = New Galnelio.Gui.Components.Font
+            .Font = Galnelio.basisFont
             ' Existing columns are cleared first so that repeated calls do not add duplicate
             ' columns.
             .Columns.Clear()

@@ -100,7 +100,7 @@ Partial Public Class FrmWechselrichter
             For i = 0 To Me.lvMPPTracker.Items.Count - 1
                 If i <= (p_wr.ListMPPTracker.Count - 1) Then
                     Dim UmrichterMPPTItem As ListViewItem = Me.lvMPPTracker.Items(i)
-                    Dim UmrichterMPPT As UmrichterMPPTracker = p_wr.ListMPPTracker(i)
+                    Dim UmrichterMPPT As Galnelio.Datentypen.MPPTracker = p_wr.ListMPPTracker(i)
 
                     ' A Nothing entry leaves that row as it was, with neither new values nor
                     ' blanks.

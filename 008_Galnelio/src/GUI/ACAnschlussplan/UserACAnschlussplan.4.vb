@@ -398,7 +398,7 @@ Namespace GUI.ACAnschlussplan
                 Next
 
                 ' Runs only after every inverter row exists, with the whole plan.
-                aktualisiereVerteilungen(p_Anschlussplan)
+                schreibeWerteUnterverteilungen(p_Anschlussplan)
 
                 ' Unterverteilung
                 If p_Anschlussplan.Unterverteilung IsNot Nothing Then

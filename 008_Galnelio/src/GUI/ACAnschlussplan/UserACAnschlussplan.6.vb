@@ -135,7 +135,7 @@ Namespace GUI.ACAnschlussplan
             subitem.Text = decSpannungsabfall.ToString("G29") & " %"
 
             ' The colour is based on the capped value.
-            setFarbeSpannungsabfall(decSpannungsabfall, intWRID)
+            setSpannungsfall(decSpannungsabfall, intWRID)
 
         End Sub
 

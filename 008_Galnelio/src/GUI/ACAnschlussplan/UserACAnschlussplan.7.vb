@@ -30,7 +30,7 @@ Partial Public Class UserACAnschlussplan
         ' suffix makes CInt throw.
         index = CInt(CType(sender, Galnelio.Controls.ComboBox).Name.Replace("comboKabelquerschnittAbWR", ""))
         RaiseEvent Kabelquerschnitt_AbWR_Changed(Me, index, CStr(CType(sender, Galnelio.Controls.ComboBox).SelectedItem), queerschnittSub)
-        Me.TextBoxSchreibender_TextChanged(sender, embedded, index, queerschnittSub)
+        Me.setSpannungsabfallLVWR(sender, embedded, index, queerschnittSub)
     End Sub
 
 End Class

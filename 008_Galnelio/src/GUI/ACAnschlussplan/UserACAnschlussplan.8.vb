@@ -235,8 +235,8 @@ Namespace GUI.ACAnschlussplan
 
             If anschluss Is Nothing Then Exit Sub
 
-            Me.AktualisiereAnschlussPlan(anschluss)
-            Me.AktualisiereUnterverteilung(anschluss)
+            Me.SchreibeLeistungenAufPhase(anschluss)
+            Me.schreibeWerteUnterverteilungen(anschluss)
             Me.AktualisiereZeile(GetANO(sender), cbSender, ANANummer, itm)
 
             ' Feed-in points are only refreshed when the plan has sub-distribution items.
