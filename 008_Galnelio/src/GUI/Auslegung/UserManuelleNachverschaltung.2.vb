@@ -71,7 +71,7 @@ Partial Public Class UserManuelleNachverschaltung
             ' Only the first combination of the project list is used.
             m_GewaehlteKombination = CType(ModPVscout.g_projekt.getKombinationDataList(), Kombination.DataList).getKombinationen()(0)
 
-            m_AngepassteKombination = CType(IIf(m_GewaehlteKombination IsNot Nothing, Kombination.Data.Clone(m_GewaehlteKombination), Nothing), Kombination.Data)
+            m_AngepassteKombination = CType(IIf(m_GewaehlteKombination IsNot Nothing, m_GewaehlteKombination.getKopie(), Nothing), Kombination.Data)
 
             initKombination(m_GewaehlteKombination, True)
         Else
