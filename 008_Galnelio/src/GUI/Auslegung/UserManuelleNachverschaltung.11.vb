@@ -62,7 +62,7 @@ Partial Class UserManuelleNachverschaltung
 
         End If
 
-        aktualisiereVerschaltungsListe()
+        fillLVVerschaltung()
 
         AddHandler lvVerschaltung.SelectedIndexChanged, AddressOf lvVerschaltung_SelectedIndexChanged
 

@@ -91,7 +91,7 @@ Namespace GUI.Auslegung
                 Dim vWrType As String = CStr(m_GewaehlteKombination.getVerschaltungen(False)(index).Wechselrichter.Wechselrichtertype)
 
                 'get At type
-                Dim vWrATType As String = CStr(m_GewaehlteKombination.getVerschaltungen(False)(index).Wechselrichter.Anschlusstyp)
+                Dim vWrATType As String = m_GewaehlteKombination.getVerschaltungen(False)(index).Wechselrichter.Anschlusstyp.ToString()
 
                 ' Both embedded controls are checked for Nothing first, because the comparison
                 ' below reads both Text values.
@@ -143,7 +143,7 @@ Namespace GUI.Auslegung
                 vVerschältung.StringListe.Add(
                 vKombi.getVerschaltungen(False)(m_AktuelleGewählterVerschaltungsIndex).Wechselrichter.ID, index,
                 getAnzahlModule(index),
-                getAnzahlStrings(index),
+                GetSettedAnzahlStrings(index),
                 index,
                 getModulfeld(index),
                 getModulfeld(index).Ausrichtung,
@@ -152,7 +152,7 @@ Namespace GUI.Auslegung
             Next
 
             ' The rebuilt wiring takes effect only through this call.
-            ActivateNachverschaltungen(m_AktuelleGewählterVerschaltungsIndex,
+            setKombinationNachAenderung(m_AktuelleGewählterVerschaltungsIndex,
                                        vKombi,
                                        vVerschältung)
 
