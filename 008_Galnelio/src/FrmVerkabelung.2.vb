@@ -34,7 +34,7 @@ Partial Public Class FrmVerkabelung
         InitializeComponent()
         ' The metre-ware mode is decided by the first route list alone, so at least one list must
         ' exist. This flag must be set before initVerkabelungStandard runs.
-        m_isMeterware = p_momentaneKabelstreckeliste.getKabelStreckenListen()(0).StreckenTyp = Galnelio.Typ.Strecke.METERWARE
+        m_isMeterware = p_momentaneKabelstreckeliste.getStrecken()(0).StreckenTyp = Galnelio.Typ.Strecke.METERWARE
 
         m_arrSpannungsabfaelle = p_arrSpannungsabfaelle
         m_arrKabelstrecken = p_arrGueltigeKabelStrecken
@@ -124,7 +124,7 @@ Partial Public Class FrmVerkabelung
         lvKabelstrecken.Columns.Add(New Galnelio.Controls.ColumnHeader("Imax", 80, HorizontalAlignment.Center))
         ' The seventh column exists only when own consumption is recorded, so any code that fills
         ' rows must match this column count.
-        If eigenenVerbrauchErfassen() Then
+        If ModPVscout.istLastgangBerechnungAktiv() Then
             lvKabelstrecken.Columns.Add(New Galnelio.Controls.ColumnHeader("", 70, HorizontalAlignment.Center))
         End If
 

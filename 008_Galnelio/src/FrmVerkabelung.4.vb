@@ -144,7 +144,7 @@ Partial Public Class FrmVerkabelung
 
 		l_emCtrl = p_emCtrlKabelstreckenListe.getContainingEmbeddedControl(CType(sender, TextBoxMaskedLanguage).Name)
 
-		CType(l_emCtrl.ItemToWriteText, Verkabelung.Strecke).setLaenge(DOKS_NUMBERS(CType(sender, TextBoxMaskedLanguage).Text))
+		CType(l_emCtrl.Item.Tag, Verkabelung.Strecke).setLaenge(DOKS_NUMBERS(CType(sender, TextBoxMaskedLanguage).Text))
 
 		l_emCtrlKabeltyp = p_emCtrlKabelstreckenListe.getContainingEmbeddedControl(CType(sender, TextBoxMaskedLanguage).Name.Replace(STR_TEXTBOX_KABELLAENGE, STR_COMBO_KABELTYP))
 

@@ -67,3 +67,54 @@ Namespace Galnelio
         End Property
     End Module
 End Namespace
+
+Partial Public Class FrmWechselrichter
+
+    ' Geschrieben nach den Aufrufern (PVscout/FrmWechselrichter.2.vb).
+
+    ''' <summary>Der angemeldete Benutzer (der Windows-Benutzer), dem eine Kopie gehört.</summary>
+    Private NotInheritable Class Functions
+        Public Shared Function getCurrentBenutzer() As String
+            Return Environment.UserName
+        End Function
+    End Class
+
+    ''' <summary>Die Details des gewählten Wechselrichters, die die Maske zeigt.</summary>
+    Private m_Details As String = String.Empty
+
+    Private Sub zeigeDetails(ByVal p_Details As String)
+        m_Details = If(p_Details, String.Empty)
+    End Sub
+
+End Class
+
+Namespace Galnelio.Artikel
+    Partial Public Class Wechselrichter
+        ''' <summary>Geschrieben nach den Aufrufern (PVscout/FrmWechselrichter.2.vb): die Details des Wechselrichters (seine Typbezeichnung).</summary>
+        Public ReadOnly Property details As String
+            Get
+                Return Typbezeichnung
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class Verbindung
+        ''' <summary>Geschrieben nach den Aufrufern (FrmYSteckerInfo.vb): die Stelle der Anschlussart in der Liste der Anschlusstypen (-1 ohne sie).</summary>
+        Public ReadOnly Property AnschlussTyp As Integer
+            Get
+                Return Galnelio.Typ.Anschluss.getAnschlusstypen().IndexOf(Anschlussart)
+            End Get
+        End Property
+    End Class
+End Namespace
+
+Namespace Galnelio.Typ
+    Partial Public Class Anschluss
+        ''' <summary>Geschrieben nach den Aufrufern (FrmYSteckerInfo.vb): der Name (Textschlüssel) des Anschlusstyps.</summary>
+        Public ReadOnly Property name As String
+            Get
+                Return TextKey
+            End Get
+        End Property
+    End Class
+End Namespace

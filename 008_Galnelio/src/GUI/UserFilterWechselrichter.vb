@@ -63,7 +63,7 @@ Namespace GUI
                         If m_NSRBeachten Then
                             setMsg(Me, msg_objNSRInDeutschlandAktivieren)
                         Else
-                            msg_objNSRInDeutschlandAktivieren.unsetAll()
+                            Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, msg_objNSRInDeutschlandAktivieren)
                         End If
                         ModPVscout.g_projekt.Einspeiseregelung_UeberlastBeruecksichtigen = frmAG.chkNSR_UeberlastBetrieb.Checked
                         ModPVscout.g_projekt.Einspeiseregelung_MaxReductionTime = frmAG.tbNSR_Max_Begrenzungszeit.getValueAsDecimal

@@ -32,6 +32,11 @@ Partial Public Class UserFilterWechselrichter
 
     Friend WithEvents m_tbarPerformanceRatio As New Schieberegler With {.Name = "m_tbarPerformanceRatio", .Visible = False}
 
+    ''' <summary>Die Liste der Wechselrichter hat sich geändert: die Zahl der gewählten Wechselrichter neu zeigen.</summary>
+    Private Sub invalidate_ResultTableCache()
+        aktualisiereAnzeige()
+    End Sub
+
     ''' <summary>Die Netz- und Anlagenschutzprüfung (NSR) ist zu beachten (aus dem Filter oder dem Projekt).</summary>
     Private Function NSRPruefungAktiv() As Boolean
         Return m_NSRBeachten
@@ -231,5 +236,16 @@ Namespace Galnelio
         Public Shared Function TR(ByVal p_Schluessel As String) As String
             Return Galnelio.Sprache.Texte.getText(p_Schluessel)
         End Function
+    End Class
+End Namespace
+
+Namespace GUI.Auslegung
+    ''' <summary>Die Sprache der Masken: setzt die Texte eines Steuerelements in der eingestellten Sprache.</summary>
+    Friend NotInheritable Class Dic
+        Public NotInheritable Class MultiLanguage
+            Public Shared Sub setSystemOption(ByVal p_Control As System.Windows.Forms.Control)
+                Language.setControlTexts(p_Control)
+            End Sub
+        End Class
     End Class
 End Namespace
