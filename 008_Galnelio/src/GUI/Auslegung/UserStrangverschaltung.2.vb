@@ -15,7 +15,7 @@ Namespace GUI.Auslegung
             Try
                 Me.toggleWaitingStatus(True)
 
-                Me.roof_Strangverschaltung.SetzeScrollPosition(Point.Empty)
+                Me.roof_Strangverschaltung.Offset = Point.Empty
                 Me.info("")
                 MinWidth = 608
                 MinHeight = 290
@@ -29,9 +29,9 @@ Namespace GUI.Auslegung
 
             ' Drawing is suppressed while the colours are swapped, so the roof is not repainted
             ' with half-applied settings.
-            Me.roof_Strangverschaltung.Ansicht.ZeichnenUnterdruecken = True
-            Me.roof_Strangverschaltung.Farbeinstellungen = ModPVscout.g_FarbeinstellungenDachzeichnung(Me.roof_Strangverschaltung.Dachart)
-            Me.roof_Strangverschaltung.Ansicht.ZeichnenUnterdruecken = False
+            Me.roof_Strangverschaltung.SuspendLayout()
+            Me.roof_Strangverschaltung.farbEinstellung = ModPVscout.g_FarbeinstellungenDachzeichnung
+            Me.roof_Strangverschaltung.ResumeLayout()
 
         End Sub
 
@@ -50,15 +50,15 @@ Namespace GUI.Auslegung
                     m_Kombinationen = Nothing
                 End If
 
-                Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(holeDatenDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.getAktuelleDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 If daten IsNot Nothing Then
-                    Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
+                    Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
                     m_DatenDachzeichung = daten
-                    Me.roof_Strangverschaltung.SetzeDaten(m_DatenDachzeichung)
+                    Me.roof_Strangverschaltung.DatenZeichnung = m_DatenDachzeichung
                     ' In this view the modules can be neither edited nor moved; only the wiring
                     ' changes.
-                    Me.roof_Strangverschaltung.Bearbeitbar = False
-                    Me.roof_Strangverschaltung.Verschiebbar = False
+                    Me.roof_Strangverschaltung.AllowDachManuellVerarbeiten = False
+                    Me.roof_Strangverschaltung.AllowX_YPfeil = False
                 End If
 
                 ' If no drawing has been loaded yet, m_DatenDachzeichung is Nothing here and the
@@ -110,23 +110,23 @@ Namespace GUI.Auslegung
                 End If
             Next
 
-            Me.roof_Strangverschaltung.SetzeDaten(m_DatenDachzeichung)
+            Me.roof_Strangverschaltung.DatenZeichnung = m_DatenDachzeichung
             Me.roof_Strangverschaltung.Refresh()
 
             ' After wiring, the view always returns to string view, even if cable view was active.
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
+            Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
 
         End Sub
 
         Public Sub SetzeStrangverschaltungStringansicht()
 
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.Strangverschaltung
+            Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
 
         End Sub
 
         Public Sub SetzeStrangverschaltungKabelansicht()
 
-            Me.roof_Strangverschaltung.Ansicht.DachModus = Galnelio.Dachzeichnung.enumDachModus.StrangverschaltungVekabelungsEbene
+            Me.roof_Strangverschaltung.AktiviereAnsichtVekabelung(Me, EventArgs.Empty)
 
         End Sub
 
@@ -159,10 +159,10 @@ Namespace GUI.Auslegung
             RaiseEvent eventWaitingStatusChanged(True)
 
             ' Zoomen
-            If Me.roof_Strangverschaltung.Skalierung <> 0.0F Then
+            If Me.roof_Strangverschaltung.ScaleFactor <> 0.0F Then
                 ' Zoom in and out pass relative factors (2 and 0.5), so 1 / ZoomFaktor returns to
                 ' factor 1, e.g. ZoomFaktor 4 gives Zoomen(0.25).
-                Me.roof_Strangverschaltung.Zoomen(1.0F / Me.roof_Strangverschaltung.Ansicht.ZoomFaktor)
+                Me.roof_Strangverschaltung.Zoomen(1.0F / Me.roof_Strangverschaltung.ScaleFactor)
             End If
 
             RaiseEvent eventWaitingStatusChanged(False)
@@ -205,14 +205,14 @@ Namespace GUI.Auslegung
 
             ' Spacing is only computed for this mounting system type; for any other, the ByRef
             ' values stay as the caller passed them.
-            If TypeOf CType(Me.roof_Strangverschaltung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
-                r_AbstandPVModuleHorizontal_mm = CType(Me.roof_Strangverschaltung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandHorizontal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
+            If TypeOf CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
+                r_AbstandPVModuleHorizontal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandHorizontal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
                 ' Only concrete roofs pass the module into the vertical spacing calculation; other
                 ' roof constructions pass Nothing.
-                If Me.roof_Strangverschaltung.Daten.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
-                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
+                If Me.roof_Strangverschaltung.DatenZeichnung.Dachkonstruktionsart = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
+                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
                 Else
-                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.Daten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, Nothing)
+                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, Nothing)
                 End If
             End If
 
