@@ -26,7 +26,7 @@ Partial Public Class UserStrangverschaltung
 #Region "saveMe"
     Public Sub SaveMe() Implements IReloadable.SaveMe
         ' Uses the same save settings as deactivation in setDeaktiv.
-        RaiseEvent eventDachdatenSpeichern(Me, New EventArgs, New Drawing.UserRoofSaveSettings(Roof1, Roof1.roofMountingSystem, False, True))
+        RaiseEvent eventDachdatenSpeichern(Me, New EventArgs, Roof1.DatenZeichnung)
     End Sub
 #End Region
 
@@ -77,7 +77,7 @@ Partial Public Class UserStrangverschaltung
         End Try
 
         If Roof1.Roofsized Then
-            Roof1.setGuiRoofsize(True)
+            Roof1.zoomFit()
             ' The flag is cleared after the size is applied, so the next activation does not apply
             ' it again.
             Roof1.Roofsized = False
@@ -85,8 +85,8 @@ Partial Public Class UserStrangverschaltung
         Me.IsAktiv = True
         Me.aktualisiereAnzeige()
         ' The drawing is locked here and switched to string wiring after the display refresh.
-        Roof1.Roof.EditEnabled = False
-        Roof1.Roof.DachModus = enumDachModus.strangVerschaltung
+        Roof1.AllowDachManuellVerarbeiten = False
+        Roof1.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
         ' Clears the busy state when activation is finished.
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
@@ -111,10 +111,10 @@ Partial Public Class UserStrangverschaltung
             ' When the test reports True, the roof is taken into the project's roof list and the
             ' selection cleared before the roof data is saved.
             If PreventListChangedEvent Then
-                Me.Projekt.Dachliste.uebernehmen(Roof1)
+                Me.Projekt.Dachliste.uebernehmen(Roof1.DatenZeichnung)
                 Me.Auswahl = Nothing
             End If
-            RaiseEvent eventDachdatenSpeichern(Me, New EventArgs, New Drawing.UserRoofSaveSettings(Roof1, Roof1.roofMountingSystem, False, True))
+            RaiseEvent eventDachdatenSpeichern(Me, New EventArgs, Roof1.DatenZeichnung)
         End If
     End Sub
 #End Region
