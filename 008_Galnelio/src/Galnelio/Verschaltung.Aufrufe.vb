@@ -125,21 +125,12 @@ Namespace Galnelio
     Partial Public Class Verschaltung
 
         ''' <summary>
-        ''' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): Angaben zum Strang der
-        ''' Verschaltung; gesetzt von der Auslegung, sonst wie .NET sie vorgibt.
+        ''' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.8.vb): ob der Strang (Verschaltung.Strang)
+        ''' seine Anschlussklemmen gespiegelt verteilt; gesetzt von der Auslegung, sonst False.
         ''' </summary>
-        Public Class StrangDaten
+        Partial Public Class StrangDaten
             Public Property IsGespiegelteAnschlussklemmenverteilung As Boolean
-            Public Property ModulAnzahl As Integer
         End Class
-
-        Private ReadOnly m_Strang As New StrangDaten
-
-        Public ReadOnly Property Strang As StrangDaten
-            Get
-                Return m_Strang
-            End Get
-        End Property
 
         ''' <summary>Anzahl der String-Eingänge am MPP-Tracker p_Index des Wechselrichters (0 ohne ihn).</summary>
         Friend Shared Function AnzahlStringsBeiMPPT(ByVal p_Wechselrichter As Object, ByVal p_Index As Integer) As Integer

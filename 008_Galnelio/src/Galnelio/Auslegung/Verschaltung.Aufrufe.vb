@@ -80,14 +80,9 @@ Namespace Galnelio.Artikel
     End Class
 
     Partial Public Class Freischalter
-        ' Die Kennwerte des Freischalters unter den Namen des Tooltips (GUI/Auslegung/UserAuslegungItem.5.vb).
+        ' Die Kennwerte des Freischalters unter den Namen des Tooltips (GUI/Auslegung/UserAuslegungItem.5.vb; seinen Typ setzt Galnelio/Druck/Artikel.Druck.vb).
 
-        ''' <summary>Der Typ (die Artikelnummer) des Freischalters.</summary>
-        Public ReadOnly Property Typ As String
-            Get
-                Return Artikelnummer
-            End Get
-        End Property
+
 
         Public Function getNennstromInA() As Decimal
             Return ImaxGesamt_A

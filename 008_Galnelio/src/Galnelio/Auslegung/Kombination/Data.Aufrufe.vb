@@ -53,3 +53,30 @@ Namespace Galnelio.Auslegung.Kombination
     End Class
 
 End Namespace
+
+Namespace Galnelio.Auslegung.Kombination
+
+    Partial Public Class DataList
+
+        ''' <summary>
+        ''' Geschrieben nach den Aufrufern (GUI/Auslegung/UserStrangverschaltung.2.vb): die interne
+        ''' Verschaltung (ihr Index), an der Module der Leistung p_Leistung_W hängen, in der ersten
+        ''' Kombination; 0, wenn keine Klemme solche Module trägt.
+        ''' </summary>
+        Public Function ermittleKombinationsIndex(ByVal p_Leistung_W As Integer, ByVal p_Dachflaeche As Object) As Integer
+            If getKombinationen() Is Nothing OrElse getKombinationen().Count = 0 OrElse getKombinationen()(0) Is Nothing Then Return 0
+            Dim verschaltungen As List(Of Verschaltung) = getKombinationen()(0).getVerschaltungen(False)
+            If verschaltungen Is Nothing Then Return 0
+            For Each v As Verschaltung In verschaltungen
+                If v Is Nothing OrElse v.getAnschlussklemmen() Is Nothing OrElse v.getAnschlussklemmen().ArrAnschlussklemmen Is Nothing Then Continue For
+                For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In v.getAnschlussklemmen().ArrAnschlussklemmen
+                    Dim modul As Galnelio.Artikel.PVModul = If(klemme Is Nothing, Nothing, TryCast(klemme.PVModul, Galnelio.Artikel.PVModul))
+                    If modul IsNot Nothing AndAlso CInt(modul.Pmpp_W) = p_Leistung_W Then Return klemme.InterneVerschaltungsIndex
+                Next
+            Next
+            Return 0
+        End Function
+
+    End Class
+
+End Namespace
