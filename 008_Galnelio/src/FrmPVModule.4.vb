@@ -22,7 +22,7 @@ Partial Public Class FrmPVModule
             ' matching module in the list wins.
             If thePvModulEnt.Hersteller.Equals(Me.dgvPVModule.SelectedRows(0).Cells(1).Value) Then
 
-                If thePvModulEnt.Typ.Bezeichnung.Equals(Me.dgvPVModule.SelectedRows(0).Cells(2).Value) Then
+                If thePvModulEnt.Typ.Equals(Me.dgvPVModule.SelectedRows(0).Cells(2).Value) Then
 
                     m_aktuelzuEditierendesPvModul = thePvModulEnt
 

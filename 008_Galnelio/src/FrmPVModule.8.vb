@@ -31,7 +31,7 @@ Partial Public Class FrmPVModule
                 If String.Equals(MelvaToModul.Artikelnummer, p_BenutzerModul.Artikelnummer) Then
                     If String.Equals(MelvaToModul.Hersteller, p_BenutzerModul.Hersteller) Then
                         bVorhanden = True
-                    ElseIf String.Equals(MelvaToModul.Hersteller.Kurzname, p_BenutzerModul.Hersteller) Then
+                    ElseIf String.Equals(MelvaToModul.Herstellername, p_BenutzerModul.Hersteller) Then
                         bVorhanden = True
                     End If
                 End If

@@ -53,4 +53,101 @@ Partial Public Class FrmPVModule
         End Get
     End Property
 
+    ''' <summary>
+    ''' Zeigt ein eigenes PV-Modul in den Eingabefeldern, die getBenutzerPVModul wieder ausliest (aus dem Aufrufer
+    ''' buEdit_Click geschrieben); die Temperaturkoeffizienten stehen als absolute Werte (A/K, V/K) darin.
+    ''' </summary>
+    Private Sub ZeigePVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.TextBoxArtikelnummer.Text = p_PVModul.Artikelnummer
+        If p_PVModul.Bezeichnung IsNot Nothing Then
+            Me.TextBoxBezeichnungDeutsch.Text = p_PVModul.Bezeichnung.Text_DE
+            Me.TextBoxBezeichnungEnglisch.Text = p_PVModul.Bezeichnung.Text_EN
+        End If
+        Me.TextBoxImpp.Text = CStr(p_PVModul.Impp_A)
+        Me.TextBoxIsc.Text = CStr(p_PVModul.Isc_A)
+        Me.TextBoxPNenn.Text = CStr(p_PVModul.Pmpp)
+        Me.TextBoxVmpp.Text = CStr(p_PVModul.Umpp_V)
+        Me.TextBoxVoc.Text = CStr(p_PVModul.Uoc_V)
+        Me.TextBoxTkImpp.Text = CStr(p_PVModul.TK_Impp_AproK)
+        Me.TextBoxTkIsc.Text = CStr(p_PVModul.TK_Isc_AproK)
+        Me.TextBoxTkVmpp.Text = CStr(p_PVModul.TK_Umpp_VproK)
+        Me.TextBoxTkVoc.Text = CStr(p_PVModul.TK_Uoc_VproK)
+        Me.TextBoxLaenge.Text = CStr(p_PVModul.Laenge)
+        Me.TextBoxBreite.Text = CStr(p_PVModul.Breite)
+        Me.TextBoxGewicht.Text = CStr(p_PVModul.Gewicht)
+        Me.TextBoxHoehe.Text = CStr(p_PVModul.Dicke_mm)
+        Me.TextBoxWirkungsgrad.Text = CStr(p_PVModul.Wirkungsgrad * 100)
+        Me.TextBoxMaxSystemspannung.Text = CStr(p_PVModul.UmaxSystem_V)
+    End Sub
+
+    ''' <summary>
+    ''' Die mitgelieferten PV-Module in die Modultabelle (Nr., Hersteller, Typ), wie buEdit_Click sie liest; die
+    ''' Tabelle wird dabei neu begonnen (aus dem Aufrufer fillListViews geschrieben).
+    ''' </summary>
+    Private Sub fillListViewMelvaTo()
+        If Me.dgvPVModule.ColumnCount < 3 Then Me.dgvPVModule.ColumnCount = 3
+        Me.dgvPVModule.Rows.Clear()
+        If Me.m_PVModuleListMelvaTo Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListMelvaTo
+            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.Typ)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die mitgelieferten PV-Module in die Kopierliste (Nr., Bezeichnung, Hersteller), wie die Kopie sie liest.
+    ''' </summary>
+    Private Sub fillListViewCopy(ByVal p_PVModuleListe As List(Of Galnelio.Artikel.PVModul))
+        Me.lvListeCopy.Items.Clear()
+        If p_PVModuleListe Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In p_PVModuleListe
+            Dim lvItem As New ListViewItem(CStr(Me.lvListeCopy.Items.Count + 1))
+            lvItem.SubItems.Add(pvModul.GetModulBezeichnung())
+            lvItem.SubItems.Add(pvModul.Hersteller)
+            Me.lvListeCopy.Items.Add(lvItem)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die eigenen PV-Module in die Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), die Import-/Exportliste
+    ''' und die Modultabelle (Nr., Hersteller, Typ), wie Löschen, Export und buEdit_Click sie lesen.
+    ''' </summary>
+    Private Sub fillListViewBenutzer()
+        Me.lvListeOverview.Items.Clear()
+        Me.lvListeImportExport.Items.Clear()
+        If Me.m_PVModuleListBenutzer Is Nothing Then Exit Sub
+        If Me.dgvPVModule.ColumnCount < 3 Then Me.dgvPVModule.ColumnCount = 3
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
+            Dim lvItem As New ListViewItem(CStr(Me.lvListeOverview.Items.Count + 1))
+            lvItem.SubItems.Add(pvModul.GetModulBezeichnung())
+            lvItem.SubItems.Add(pvModul.Hersteller)
+            lvItem.Tag = pvModul
+            Me.lvListeOverview.Items.Add(lvItem)
+            Me.lvListeImportExport.Items.Add(CType(lvItem.Clone(), ListViewItem))
+            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.Typ)
+        Next
+    End Sub
+
+End Class
+
+
+''' <summary>
+''' Eingabefeld eines Modulkennwerts mit seiner Einheit, wie es die Umrechnungen der Temperaturkoeffizienten
+''' (FrmPVModule.4) lesen und setzen (aus den Aufrufern geschrieben): ParsedValue ist der Zahlenwert des Textes.
+''' </summary>
+Public Class KennwertFeld
+    Inherits Galnelio.Controls.TextBox
+
+    Public Property Einheit As String
+
+    Public Property ParsedValue As Double
+        Get
+            Dim wert As Double
+            Double.TryParse(Me.Text, wert)
+            Return wert
+        End Get
+        Set(ByVal value As Double)
+            Me.Text = CStr(value)
+        End Set
+    End Property
+
 End Class

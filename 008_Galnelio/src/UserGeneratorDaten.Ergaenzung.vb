@@ -55,4 +55,119 @@ Partial Public Class UserGeneratorDaten
         End Get
     End Property
 
+    ' ---- Aus den Aufrufern geschrieben (die Dachart-Wahl und die Vorgaben der Eingaben) ----
+
+    ''' <summary>Die gewählte Dachart der Eingaben, wie RadioButtonDachartChanged sie setzt.</summary>
+    Private m_Dachart As Galnelio.Typ.Dachart
+
+    ''' <summary>Merkt die gewählte Dachart (aus den Aufrufern in RadioButtonDachartChanged geschrieben).</summary>
+    Private Sub setzeDachart(ByVal p_Dachart As Galnelio.Typ.Dachart)
+        m_Dachart = p_Dachart
+    End Sub
+
+    ''' <summary>Schreibt die Eingaben in die Daten des Dachs (wie SaveMe: generatorDatenSchreiben); aus setDeaktiv geschrieben.</summary>
+    Private Sub schreibeGuiWerteInDatenXml()
+        RaiseEvent generatorDatenSchreiben(Me, Me)
+    End Sub
+
+    ''' <summary>Legt ein Dach der gewählten Art mit ihren Vorgabewerten an und schreibt es in die Daten (aus RadioButtonDachartChanged geschrieben).</summary>
+    Private Sub erstelleFlachdach()
+        setDefaultFlachdach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    Private Sub erstelleSatteldach()
+        setDefaultSatteldach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    Private Sub erstellePultdach()
+        setDefaultPultdach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    Private Sub erstelleWalmdach()
+        setDefaultWalmdach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    Private Sub erstelleKrueppelwalmdach()
+        setDefaultKrueppelwalmdach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    ''' <summary>Mansard- und Vordach haben keine eigenen Vorgabewerte: die Eingaben werden so geschrieben, wie sie stehen.</summary>
+    Private Sub erstelleMansarddach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    Private Sub erstelleVordach()
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    ''' <summary>Keine Dachart gewählt: die gemerkte Dachart fällt weg, die Eingaben werden so geschrieben.</summary>
+    Private Sub entferneDach()
+        m_Dachart = Nothing
+        schreibeGuiWerteInDatenXml()
+    End Sub
+
+    ''' <summary>
+    ''' Gespeicherte und Standard-Vorgaben der Eingaben (Modulreihen des Flachdachs, Vorgabe, Anstellwinkel): gehaltene
+    ''' Werte, 0 bis die Daten sie setzen (aus den Aufrufern geschrieben; die Aufrufer nehmen nur Werte über 0).
+    ''' </summary>
+    Public Property GespeicherteAnzahlReihenWert As Decimal
+    Public Property StandardAnzahlReihenWert As Decimal
+    Public Property GespeicherteVorgabeWert As Decimal
+    Public Property StandardVorgabeWert As Decimal
+    Public Property RegistrierterAnstellwinkelWert As Decimal
+    Public Property StandardAnstellwinkelWert As Decimal
+
+    Private Function gespeicherteAnzahlReihen() As Decimal
+        Return GespeicherteAnzahlReihenWert
+    End Function
+
+    Private Function standardAnzahlReihen() As Decimal
+        Return StandardAnzahlReihenWert
+    End Function
+
+    Private Function getGespeicherteVorgabe() As Decimal
+        Return GespeicherteVorgabeWert
+    End Function
+
+    Private Function getStandardVorgabe() As Decimal
+        Return StandardVorgabeWert
+    End Function
+
+    Private Function getRegistrierterAnstellwinkel() As Decimal
+        Return RegistrierterAnstellwinkelWert
+    End Function
+
+    Private Function getStandardAnstellwinkel() As Decimal
+        Return StandardAnstellwinkelWert
+    End Function
+
+    ''' <summary>Ob die Neigung des Flachdachs frei eingegeben werden darf: gehaltener Wert, aus (aus dem Aufrufer geschrieben).</summary>
+    Public Property FlachdachNeigungIstFrei As Boolean
+
+    Private Function flachdachNeigungFrei() As Boolean
+        Return FlachdachNeigungIstFrei
+    End Function
+
+    ''' <summary>Ob ein Auswahlfeld einen Wert zeigt (aus den Aufrufern in setDeaktiv geschrieben: nur dann wird er gelesen).</summary>
+    Private Function getVal(ByVal p_Feld As System.Windows.Forms.Control) As Boolean
+        Return p_Feld IsNot Nothing AndAlso Not String.IsNullOrEmpty(p_Feld.Text)
+    End Function
+
+    ''' <summary>Zeigt die Material-Auswahl (und ohne p_NurMaterial auch die Materialart) oder blendet sie aus (aus initStahlUndBlech geschrieben).</summary>
+    Private Sub setzeSichtbarkeitMaterial(ByVal p_Sichtbar As Boolean, ByVal p_NurMaterial As Boolean)
+        Me.ComboMaterial.Visible = p_Sichtbar
+        Me.ComboMaterialart.Visible = p_Sichtbar AndAlso Not p_NurMaterial
+    End Sub
+
+    ''' <summary>Die Blechdicken folgen der gewählten Materialart (aus initStahlUndBlech geschrieben).</summary>
+    Private Sub aktualisiereMaterialart(ByVal p_Materialart As Galnelio.Typ.Materialart)
+        Me.initBlechdicken(p_Materialart)
+    End Sub
+
 End Class
+
