@@ -232,7 +232,7 @@ Partial Public Class UserDachZeichnung
                 Dim oberer As Boolean = False
                 ' The top edge moves only when some module in the field has no neighbour above it.
                 For Each row As Integer In modulfeld.arrPVmodule
-                    If Not Roof1.PVModulNachId(row).HatNachbarOben Then
+                    If Not Roof1.PVModulNachId(row).hatOberenNachbar Then
                         oberer = True
                         Exit For
                     End If

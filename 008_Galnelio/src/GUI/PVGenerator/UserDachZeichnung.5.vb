@@ -27,7 +27,7 @@ Partial Public Class UserDachZeichnung
                 ' Nothing is what gets passed on.
                 fehlerKragarm = False
                 For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.intelliDachEinheit.RoofElements.ListePVModule
-                    If modul.IsKragarmZuGross Then
+                    If modul.HasError Then
                         fehlerKragarm = True
                         Exit For
                     End If
@@ -50,7 +50,7 @@ Partial Public Class UserDachZeichnung
             If Me.intelliDachEinheit.RoofElements.ListePVModule.Count > 0 Then
                 For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.intelliDachEinheit.RoofElements.ListePVModule
                     If Not modul Is Nothing Then
-                        If modul.IsKragarmZuGross Then
+                        If modul.HasError Then
                             Return False
                         End If
                     End If

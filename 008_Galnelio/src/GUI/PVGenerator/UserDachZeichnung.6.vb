@@ -99,9 +99,9 @@ Partial Public Class UserDachZeichnung
                                                         ' matches when R1 is not greater than R2 on either
                                                         ' axis. A point inside the boxes of two rails is
                                                         ' added once per rail.
-                                                        If rp.positionInCM.Y >= rail.R1.positionInCM.Y AndAlso rp.positionInCM.Y <= rail.R2.positionInCM.Y Then
+                                                        If rp.positionInCM.Y >= rail.Top_cm AndAlso rp.positionInCM.Y <= rail.Bottom_cm Then
 
-                                                            If rp.positionInCM.X >= rail.R1.positionInCM.X AndAlso rp.positionInCM.X <= rail.R2.positionInCM.X Then
+                                                            If rp.positionInCM.X >= rail.Left_cm AndAlso rp.positionInCM.X <= rail.Right_cm Then
 
                                                                 ListeRafterPointInFeld.Add(rp)
 
