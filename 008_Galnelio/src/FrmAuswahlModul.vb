@@ -154,7 +154,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             '
 
             'Kurzbeschreibung
-            Me.textKurzbeschreibung.Text = pvm.Kurzbeschreibung.ToString
+            Me.textKurzbeschreibung.Text = pvm.GetModulBezeichnung()
 
             'Hersteller-Modell-Bezeichnung
             Me.textHerstellermodellBezeichnung.Text = pvm.Typ.ToString
@@ -164,7 +164,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
 
             'Modultyp
 
-            Me.textModultyp.Text = pvm.Zelltyp.ToString
+            Me.textModultyp.Text = pvm.Zellenmaterial.ToString
 
             'Steckertyp
             Me.textSteckertyp.Text = pvm.Anschluss.ToString
@@ -177,7 +177,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             Me.textIPbewertung.Text = pvm.IPBewertung
 
             'Gewicht
-            Me.textGewicht.Text = pvm.Masse.Gewicht.ToKgString _
+            Me.textGewicht.Text = pvm.Gewicht_Kg.ToKgString _
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Möglichste Leistung
@@ -189,7 +189,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Modulbreite
-            Me.textModulBreite.Text = pvm.Masse.Breite.ToMString _
+            Me.textModulBreite.Text = (pvm.Breite_mm / 1000D).ToMString _
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Leistung pro qm bei Einbruch
@@ -204,7 +204,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             End If
 
             'Modulhöhe
-            Me.textModulhoehe.Text = pvm.Masse.Hoehe.ToMString _
+            Me.textModulhoehe.Text = (pvm.Laenge_mm / 1000D).ToMString _
             (Enums.Praefix.null, Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen)
 
             'Fertigungsart
@@ -228,9 +228,9 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             ' The link is cleared first so modules that are not GarleRen show no manufacturer link.
             Me.textLinkHersteller.Text = String.Empty
 
-            If TypeOf pvm Is ModDatenbankGarleRen.GarleRenModul Then
+            If TypeOf CObj(pvm) Is ModDatenbankGarleRen.GarleRenModul Then
 
-                moduldetails = CType(pvm, ModDatenbankGarleRen.GarleRenModul)
+                moduldetails = CType(CObj(pvm), ModDatenbankGarleRen.GarleRenModul)
 
                 'Link Hersteller
                 txt = moduldetails.link_Hersteller

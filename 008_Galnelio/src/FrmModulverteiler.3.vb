@@ -52,9 +52,9 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 				' Sub-items must stay in the same order as the columns added in
 				' initListViewImportExport.
 				With lvwi.SubItems
-					.Add(modulverteiler.Asset)
+					.Add(modulverteiler.Name)
 					.Add(modulverteiler.Anschluss.ToString())
-					.Add(modulverteiler.getAnschlussType.ToString())
+					.Add(modulverteiler.DCAnschluss.ToString())
 					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With
@@ -77,9 +77,9 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 				lvwi = New ListViewItem(CStr(intCounter))
 
 				With lvwi.SubItems
-					.Add(modulverteiler.Asset)
+					.Add(modulverteiler.Name)
 					.Add(modulverteiler.Anschluss.ToString())
-					.Add(modulverteiler.getAnschlussType.ToString())
+					.Add(modulverteiler.DCAnschluss.ToString())
 					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With
@@ -102,9 +102,9 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 				lvwi = New ListViewItem(CStr(intCounter))
 
 				With lvwi.SubItems
-					.Add(modulverteiler.Asset)
+					.Add(modulverteiler.Name)
 					.Add(modulverteiler.Anschluss.ToString())
-					.Add(modulverteiler.getAnschlussType.ToString())
+					.Add(modulverteiler.DCAnschluss.ToString())
 					.Add(modulverteiler.ID.ToString())
 					.Add(modulverteiler.Stückzahl.ToString("G"))
 				End With

@@ -119,7 +119,7 @@ Partial Public Class FrmModulverteiler
                 Me.txtStk.Text = DB_String(.Stückzahl)
                 Me.chkUeberspannungsschutz.Checked = .Ueberspannungsschutz
                 Me.chkTrennschalter.Checked = .Trennschalter
-                Me.cbAnschluss.setSelectedTypeOf(.Anschluss)
+                Me.CmBxAnschlussType.SelectedItem = .Anschluss
                 Me.txtpreis.Text = DB_String(.Preis)
                 Me.txtUnterkonstruktion.Text = DB_String(.UnterkonstruktionFestpreis)
             End With
@@ -141,7 +141,7 @@ Partial Public Class FrmModulverteiler
             .setStückzahl(Me.txtStk.getValueAsInteger(0))
             .setUnterkonstruktionFestpreis(Me.txtUnterkonstruktion.getValueAsDouble(0))
             .setPreis(Me.txtpreis.getValueAsDouble(0))
-            .setAnschluss(Me.cbAnschluss.getSelectedTypeOf)
+            .setAnschluss(CType(Me.CmBxAnschlussType.SelectedItem, Galnelio.Typ.Anschluss))
             .setUeberspannungsschutz(Me.chkUeberspannungsschutz.Checked)
             .setTrennschalter(Me.chkTrennschalter.Checked)
             .setUnit(Typ.Unit.STUECK)

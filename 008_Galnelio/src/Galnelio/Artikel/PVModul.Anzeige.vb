@@ -50,6 +50,12 @@ Namespace Galnelio.Artikel
             Return Me.Technologie.ToString()
         End Function
 
+        ''' <summary>Die Schutzart-Bewertung (IP) des Moduls, die die Moduldetails zeigen: gehaltener Text, leer bis die Daten ihn setzen (aus FrmAuswahlModul geschrieben).</summary>
+        Public Property IPBewertung As String = String.Empty
+
+        ''' <summary>Die Einspeisevergütung, die die Moduldetails zeigen: gehaltener Wert, 0 bis die Daten ihn setzen (aus FrmAuswahlModul geschrieben).</summary>
+        Public Property EEG As Decimal
+
     End Class
 
 End Namespace

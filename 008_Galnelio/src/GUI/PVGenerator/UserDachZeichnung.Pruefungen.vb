@@ -1,0 +1,72 @@
+Namespace GUI.PVGenerator
+Partial Class UserDachZeichnung
+    ' ---- Aus den Aufrufern geschrieben (Session 6): Prüfungen, Abstände und Zustände der Dachzeichnung ----
+
+    ''' <summary>
+    ''' Modulabstand quer zur Sparrenrichtung (mm), den das gelegte Gestellsystem für die Lage und das Modul angibt
+    ''' (BaseGestellsystem.getAbstandPVModuleHorizontal_mm); aus Roof1_AbstandZwischenDenPVModulenBerechnen geschrieben.
+    ''' </summary>
+    Public Shared Function DatenDachzeichnungAbstandzwischenDenPVModulenBerechnen(ByVal p_Gestellsystem As Object, ByVal p_IstHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
+        Return DirectCast(p_Gestellsystem, PVscout.Dachzeichnung.BaseGestellsystem).getAbstandPVModuleHorizontal_mm(p_IstHochkant, p_PVModul)
+    End Function
+
+    ''' <summary>Modulabstand in Sparrenrichtung (mm): BaseGestellsystem.getAbstandPVModuleVertikal_mm.</summary>
+    Public Shared Function DatenDachzeichnungAbstandzwischenDenPVModulenBerechnenIn_Sparrenrichtung(ByVal p_Gestellsystem As Object, ByVal p_IstHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
+        Return DirectCast(p_Gestellsystem, PVscout.Dachzeichnung.BaseGestellsystem).getAbstandPVModuleVertikal_mm(p_IstHochkant, p_PVModul)
+    End Function
+
+    ''' <summary>Die Neigung, gegen die die Warnungen des Flachdachs prüfen: die Dachneigung der Zeichnung (Grad).</summary>
+    Private Function getMaxNeigung(ByVal p_dz As PVscout.Dachzeichnung.DatenDachzeichnung) As Integer
+        Return p_dz.DachNeigung_grad
+    End Function
+
+    ''' <summary>Ein Modul liegt am Rand des Feldes, wenn ihm auf einer Seite der Nachbar fehlt.</summary>
+    Private Function PVModuleAmRand(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Boolean
+        Return Not (p_Modul.hatLinkenNachbar AndAlso p_Modul.hatRechtenNachbar AndAlso p_Modul.hatOberenNachbar AndAlso p_Modul.hatUnterenNachbar)
+    End Function
+
+    ''' <summary>Der Schienenkopf liegt in der Breite, wenn die Schiene waagerecht läuft.</summary>
+    Private Function schienenkopf_liegt_in_der_Breite(ByVal p_Schiene As Galnelio.Dachzeichnung.Controls.Rail) As Boolean
+        Return p_Schiene.istHorizontal()
+    End Function
+
+    ''' <summary>Der Kragarm ist in Ordnung, wenn die Kragarmprüfung (UeberschrittenenKragarmPruefen) kein Modul markiert hat.</summary>
+    Private Function IsKragarmOK(ByVal p_RoofElements As Galnelio.Dachzeichnung.RoofElemente) As Boolean
+        If p_RoofElements Is Nothing OrElse p_RoofElements.ListePVModule Is Nothing Then Return True
+        For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In p_RoofElements.ListePVModule
+            If modul IsNot Nothing AndAlso modul.HasError Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Der Text der zuletzt gesetzten Statusmeldung der Ansicht.</summary>
+    Public Property StatusText As String
+
+    Private Sub setLabelText(ByVal p_Text As String)
+        Me.StatusText = p_Text
+    End Sub
+
+    ''' <summary>Ob der Befestiger der gelegten Anlage nachgewiesen ist: gehaltener Wert, nicht nachgewiesen bis die Statik ihn setzt.</summary>
+    Public Property BefestigerIstNachgewiesen As Boolean
+
+    Private Function BefestigerNachgewiesen(ByVal p_dz As PVscout.Dachzeichnung.DatenDachzeichnung) As Boolean
+        Return BefestigerIstNachgewiesen
+    End Function
+
+    ''' <summary>Das Fenster, in dem die Dachzeichnung steht, wenn sie nicht als eigenes Fenster gezeigt wird.</summary>
+    Friend frmDachzeichnung As New System.Windows.Forms.Form
+
+    ''' <summary>Speichert die Daten der Zeichnung (wie SaveMe).</summary>
+    Private Sub SaveMyData()
+        Me.SaveMe()
+    End Sub
+
+    ''' <summary>Ob die Auslegungsleiste gezeigt wird (beim Aktivieren an, beim Verlassen aus).</summary>
+    Public Property AuslegungsBarAktiv As Boolean
+
+    Private Sub setAuslegungsBar(ByVal p_Aktiv As Boolean)
+        Me.AuslegungsBarAktiv = p_Aktiv
+    End Sub
+
+End Class
+End Namespace
