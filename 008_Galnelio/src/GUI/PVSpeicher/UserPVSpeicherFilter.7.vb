@@ -203,7 +203,7 @@ weiterfuehren:
         Next
 
         ' The text gets the count of checked rows and the count of all rows.
-        Me.MainFrame.setMainFrameHelperLabel(String.Format(PVscout.Sprache.Sprache.getText("634"), anzahlGewaehlteArtikel, Me.lvListe.Items.Count))
+        Me.getMainFrame().setMainFrameHelperLabel(String.Format(PVscout.Sprache.Sprache.getText("634"), anzahlGewaehlteArtikel, Me.lvListe.Items.Count))
     End Sub
     Private Sub schreibeFilterWerteAufGUI(ByVal p_Filter As Galnelio.PVGenerator.FilterPVSpeicher)
 

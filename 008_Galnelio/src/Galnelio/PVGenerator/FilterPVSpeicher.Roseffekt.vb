@@ -9,6 +9,14 @@ Namespace Galnelio.PVGenerator
         ''' </summary>
         Public Property Roseffekt As Boolean
 
+        ''' <summary>
+        ''' Die Wahl der eigenen Artikel (Häkchen und Ja/Nein) und das Häkchen der Artikelauswahl, wie der Speicherfilter sie
+        ''' beim Zeigen eines gespeicherten Filters liest (aus den Aufrufern geschrieben): gehaltene Werte, aus bis gesetzt.
+        ''' </summary>
+        Public Property EigeneCheck As Boolean
+        Public Property eigenerArtikel As Boolean
+        Public Property ArtikelauswahlCheck As Boolean
+
     End Class
 
 End Namespace

@@ -1,0 +1,63 @@
+Namespace GUI.PVSpeicher
+Partial Public Class UserPVSpeicherFilter
+
+    ' ---- Aus den Aufrufern geschrieben (Session 6) ----
+
+    ''' <summary>Richtet die Auswahl der gespeicherten Filter ein (ohne vorgewählten Namen; die Gruppe der eigenen Filter bleibt zu).</summary>
+    Private Sub initFilter()
+        Me.initComboBoxPVSpeicherFilter(String.Empty, False)
+    End Sub
+
+    ''' <summary>
+    ''' Zustände des Speichers im Projekt, die die Seite liest: ob ein Speicher im Wechselrichter integriert ist, ob ein
+    ''' Zusatzspeicher erlaubt und ob die Speicherauswahl gesperrt ist. Gehaltene Werte, aus, bis das Projekt sie setzt.
+    ''' </summary>
+    Public Property SpeicherIntegriert As Boolean
+    Public Property ZusatzspeicherErlaubt As Boolean
+    Public Property SpeicherGesperrt As Boolean
+
+    Private Function isSpeicherIntegriert() As Boolean
+        Return SpeicherIntegriert
+    End Function
+
+    Private Function isZusatzspeicherErlaubt() As Boolean
+        Return ZusatzspeicherErlaubt
+    End Function
+
+    Private Function isSpeicherGesperrt() As Boolean
+        Return SpeicherGesperrt
+    End Function
+
+    ''' <summary>Ordnet die Seite nach einer Größenänderung neu an (beim ersten breiten Aktivieren erzwungen).</summary>
+    Private Sub UserPVSpeicherFilter_Resize(ByVal sender As Object, ByVal e As EventArgs)
+        Me.PerformLayout()
+    End Sub
+
+    ''' <summary>Schreibt den Filter der Seite ins Projekt (SaveMe).</summary>
+    Private Sub speicherFilter(ByVal p_GespeicherteFilter As Object)
+        g_projekt.PVSpeicherFilter = Me.getPVSpeicherFilterVonGUI()
+    End Sub
+
+    ''' <summary>Ob der Benutzer Verwalterrechte hat (nur dann bekommt der Schieber eigene Farben): gehaltener Wert, aus.</summary>
+    Public Property BenutzerIstAdmin As Boolean
+
+    Private Function isBenutzerAdmin() As Boolean
+        Return BenutzerIstAdmin
+    End Function
+
+    ''' <summary>Die Zahl der gewählten Speicher wird neu angezeigt (nach dem Ab- oder Anhaken).</summary>
+    Private Sub aktualisiereAnzahlAusgewaehlt()
+        Me.writeAnzahlPVSpeicher()
+    End Sub
+
+    Private Sub Update_AuswahlPVSpeicherListe()
+        Me.writeAnzahlPVSpeicher()
+    End Sub
+
+    ''' <summary>Nach der Wahl der Hersteller wird die Speicherliste neu nach dem Filter der Seite gefüllt.</summary>
+    Private Sub ladePVSpeicherTypen()
+        Me.filterNachPVSpeicherfilterAufGUI()
+    End Sub
+
+End Class
+End Namespace
