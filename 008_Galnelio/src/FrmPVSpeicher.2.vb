@@ -124,9 +124,9 @@ Partial Class FrmPVSpeicher
 
         lLaenderfreigabe = New List(Of Galnelio.Artikel.Laenderfreigabe.Land)
 
-        ' One entry per location in each country, keyed as countryID_locationID.
-        For Each StandortLand As Galnelio.Controls.ComboBoxItemListe In ModPVscout.g_StandortListe.Laender
-            For Each urlandItem As Galnelio.Controls.ComboBoxItemListe In ModPVscout.g_StandortListe.StandortByLand(New Common.GUID(StandortLand.ID))
+        ' One entry per country of each continent, keyed as continentID_countryID.
+        For Each StandortLand As Galnelio.Controls.ComboBoxItemListe In ModPVscout.g_StandortListe.getKontinente()
+            For Each urlandItem As Galnelio.Controls.ComboBoxItemListe In ModPVscout.g_StandortListe.getLaender(CInt(StandortLand.ID))
                 lLaenderfreigabe.Add(
                     New Galnelio.Artikel.Laenderfreigabe.Land(StandortLand.ID & "_" & urlandItem.ID, urlandItem.Name))
             Next
@@ -174,7 +174,7 @@ Partial Class FrmPVSpeicher
 
                     TextProvider.Bezeichnung = TextProvider.Bezeichnung & m_counter
 
-                    UebertrageArtikelPositionen(muster)
+                    schreibeWerte(muster)
                     userRegisterkarten.SelectRegisterkarte("pEdit")
                     m_aktuelzuEditierendesPVSpeicher = Nothing
                     Exit Sub

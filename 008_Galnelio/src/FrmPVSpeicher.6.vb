@@ -22,7 +22,7 @@ Partial Public Class FrmPVSpeicher
             With p_zuEditierendesPvSpeicher
                 Me.txtArtikelNr.Text = CStr(.Artikelnummer)
                 Me.txtHersteller.Text = CStr(.Hersteller)
-                Me.txtSerie.Text = CStr(.Hersteller.Serie)
+                Me.txtSerie.Text = CStr(.Typbezeichnung)
                 Me.txtArtikelNr.ReadOnly = False
 
                 Me.txtNennspannung.Text = CStr(Math.Round(.Nennspannung, 1))

@@ -190,7 +190,7 @@ Partial Public Class FrmPVSpeicher
 
                 li_sub.Add(p_PVspeicher.Hersteller)
 
-                li_sub.Add(p_PVspeicher.SystemArt_toString)
+                li_sub.Add(p_PVspeicher.Berechnungssystem.ToString())
 
                 itemNr = itemNr + 1
 

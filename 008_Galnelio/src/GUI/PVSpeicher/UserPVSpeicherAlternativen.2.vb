@@ -33,7 +33,7 @@ Partial Public Class UserPVSpeicherAlternativen
             .addColumn(New Galnelio.Controls.ColumnHeader(My.Resources.StringTabellenKopf.Wartungskosten, 2 * faktor, HorizontalAlignment.Right))
             ' This column exists only with this setting, so every later column shifts by one
             ' position. Row data must follow the same order.
-            If ModPVscout.g_SettingsApplication Then
+            If ModPVscout.g_SettingsApplication.zeigeSpezifischenErtrag Then
                 .addColumn(New Galnelio.Controls.ColumnHeader(My.Resources.StringTabellenKopf.Eigenverbrauchsquote, 2 * faktor, HorizontalAlignment.Right))
             End If
             .addColumn(New Galnelio.Controls.ColumnHeader(My.Resources.StringTabellenKopf.Gesamtertrag, CInt(2.5 * faktor), HorizontalAlignment.Right))

@@ -86,7 +86,7 @@ Partial Class UserPVSpeicherAlternativen
     End Sub
 
     Private Sub butAuslegungUebernehmen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim resultMessageAnswer = MsgBox(MultiLanguage.g_stringLanguage.getKonstanteString(176158),
+        Dim resultMessageAnswer = MsgBox(ModLanguage.getLanguageStringStatic(176158),
                                          MsgBoxStyle.Question + MsgBoxStyle.YesNo)
 
         If (resultMessageAnswer = MsgBoxResult.Yes) Then

@@ -1,0 +1,34 @@
+Partial Public Class FrmPVSpeicher
+
+    ' ---- Aus den Aufrufern geschrieben (Session 6) ----
+
+    ''' <summary>Der Titel des Dialogs der Länderfreigabe (derselbe Text wie im Dialog der PV-Module).</summary>
+    Private Function getLaenderfreigabe() As String
+        Return ModLanguage.getLanguageStringStatic(50327)
+    End Function
+
+    ''' <summary>Der Zusatz im Namen einer Kopie (derselbe Text wie bei der Kopie eines PV-Moduls).</summary>
+    Private Function getCopy() As String
+        Return ModLanguage.getLanguageStringStatic(83780)
+    End Function
+
+    ''' <summary>Ein Speicher ohne ID ist neu und bekommt beim Speichern eine (buSave_Click).</summary>
+    Private Function istNeuerPVSpeicher(ByVal p_PVSpeicher As Galnelio.Artikel.PvSpeicher) As Boolean
+        Return p_PVSpeicher.ID = Guid.Empty
+    End Function
+
+    ''' <summary>Die Liste der mitgelieferten Speicher steht bereit (eine fehlende wird leer angelegt); der Dialog bekommt sie vom Aufrufer.</summary>
+    Private Sub DBAccAllePVSpeicherSonS()
+        If Me.m_PVSpeicherListMelvaTo Is Nothing Then Me.m_PVSpeicherListMelvaTo = New List(Of Galnelio.Artikel.PvSpeicher)
+    End Sub
+
+    ''' <summary>Die Prüfung der Werte: erst die Namensfelder (checkName), dann die Pflichtangaben des Systems (checkPflichteingaben).</summary>
+    Private Function valueCheckBasicMethod() As Boolean
+        Return Me.checkName()
+    End Function
+
+    Private Function valueCheckSystem() As Boolean
+        Return Me.checkPflichteingaben()
+    End Function
+
+End Class

@@ -1,0 +1,69 @@
+Namespace GUI.PVGenerator
+Partial Public Class UserMenuDachzeichnung
+
+    ' ---- Aus den Aufrufern geschrieben (Session 6): Freischaltungen und Zustand des Menüs der Dachzeichnung ----
+
+    ''' <summary>Die Dachansicht gehört zur lizenzierten Dachzeichnung (ohne Lizenz nicht).</summary>
+    Private Function IstDachansichtVerfuegbar() As Boolean
+        Return ModPVscout.istDachzeichnungLizenziert()
+    End Function
+
+    ''' <summary>Der Speicher ist verfügbar, wenn er lizenziert ist (ModPVscout.istSpeicherLizenziert).</summary>
+    Private Function IstAkkuVerfuegbar() As Boolean
+        Return ModPVscout.istSpeicherLizenziert()
+    End Function
+
+    ''' <summary>Der Nennleistungsvorschlag ohne Speicher gehört zur Vollversion (ohne Lizenz nicht).</summary>
+    Private Function IstNennleistungsvorschlagVerfuegbar() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    ''' <summary>Das Ziegelraster folgt seinem Schalter (ModStyleVerwaltung.ZiegelRasterAktiv).</summary>
+    Private Function IstZiegelrasterVerfuegbar() As Boolean
+        Return ModStyleVerwaltung.ZiegelRasterAktiv()
+    End Function
+
+    ''' <summary>Ob das Programm eine gültige Lizenz hat (Lizenzverwaltung.IstLizenziert).</summary>
+    Private Function AktiveLizenz() As Boolean
+        Return Galnelio.Lizenz.Lizenzverwaltung.IstLizenziert()
+    End Function
+
+    ''' <summary>Freigeschaltet ist nur mit gültiger Lizenz, die die Vollversion freigibt.</summary>
+    Private Function IstFreigeschaltet(ByVal p_Lizenziert As Boolean) As Boolean
+        Return p_Lizenziert AndAlso Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    ''' <summary>Ob die Symbolleiste einen Farbverlauf bekommt: gehaltener Wert, aus (die Leiste behält den Hintergrund des Designers).</summary>
+    Public Property FarbverlaufAktiv As Boolean
+
+    Private Function IstFarbverlaufAktiv() As Boolean
+        Return FarbverlaufAktiv
+    End Function
+
+    ''' <summary>Die Farben des Verlaufs: die Farben der Schaltflächen des Programms (oben und unten).</summary>
+    Private ReadOnly Property BackgroundColor As System.Drawing.Color
+        Get
+            Return Global.Style.Color.Button.getButtonBackColor()
+        End Get
+    End Property
+
+    Private ReadOnly Property ContrastColor As System.Drawing.Color
+        Get
+            Return Global.Style.Color.Button.getButtonBackColorBottom()
+        End Get
+    End Property
+
+    ''' <summary>Der Hinweistext des Menüs (beim Verlassen leer).</summary>
+    Public Property HinweisText As String
+
+    ''' <summary>Schaltet das Menü beim Aktivieren der Seite ein und beim Verlassen aus.</summary>
+    Private Sub setMenueAktiv(ByVal p_Menue As UserMenuDachzeichnung, ByVal p_Aktiv As Boolean)
+        p_Menue.Enabled = p_Aktiv
+    End Sub
+
+    Private Sub setHinweis(ByVal p_Menue As UserMenuDachzeichnung, ByVal p_Text As String)
+        p_Menue.HinweisText = p_Text
+    End Sub
+
+End Class
+End Namespace
