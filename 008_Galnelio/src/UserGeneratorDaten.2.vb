@@ -139,7 +139,7 @@ Partial Public Class UserGeneratorDaten
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.KRUEPPELWALMDACH
         ElseIf Me.rbpDreieckdach.Checked = True Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.DREIECKDACH
-        ElseIf Not (Me.typZeltdach.isAktiv OrElse Me.rbpDreieckdach.Checked OrElse Me.rbpFlachdach.Checked OrElse Me.typMansarddach.isAktiv OrElse Me.rbpKrueppelwalmdach.Checked OrElse Me.rbpPultdach.Checked OrElse Me.rbpSatteldach.Checked OrElse Me.rbpSchleppdach.Checked OrElse Me.rbpWalmdach.Checked) Then
+        ElseIf Not (Me.rbnDachArtZelt.Checked OrElse Me.rbpDreieckdach.Checked OrElse Me.rbpFlachdach.Checked OrElse Me.rbnDachArtMansard.Checked OrElse Me.rbpKrueppelwalmdach.Checked OrElse Me.rbpPultdach.Checked OrElse Me.rbpSatteldach.Checked OrElse Me.rbpSchleppdach.Checked OrElse Me.rbpWalmdach.Checked) Then
             dachzeichnung.Dachart = Galnelio.Typ.Dachart.FASSADE
         End If
 

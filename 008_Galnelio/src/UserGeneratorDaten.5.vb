@@ -28,6 +28,7 @@ Partial Public Class UserGeneratorDaten
 
 
     Public Sub schreibeWerteAufGui(ByVal p_sender As Object, ByVal p_DDZ As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Me.dach = p_DDZ
 
         ' Verluste in Prozent
         txtVerlustKabel.Text = CStr(p_DDZ.VerlustKabel * 100)

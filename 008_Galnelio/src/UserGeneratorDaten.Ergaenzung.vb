@@ -169,5 +169,34 @@ Partial Public Class UserGeneratorDaten
         Me.initBlechdicken(p_Materialart)
     End Sub
 
+    ''' <summary>Die Daten des Dachs, die die Seite zeigt (schreibeWerteAufGui setzt sie); die Eingaben der Dacheindeckung beziehen sich darauf.</summary>
+    Private dach As PVscout.Dachzeichnung.DatenDachzeichnung
+
+    ''' <summary>Zeigt die Eingaben der Trapezblecheindeckung (ein- und zweispaltig) oder blendet sie aus (aus setDacheindeckungWeiterEingaben geschrieben).</summary>
+    Private Sub setTrapezEingaben(ByVal p_Anzeigen As Boolean, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Me.CheckBoxTrapezblech.Visible = p_Anzeigen
+        Me.CheckBoxTrapezblechZweispaltig.Visible = p_Anzeigen
+    End Sub
+
+    ''' <summary>Ob die Eingaben der Welleindeckung gezeigt werden (aus setDacheindeckungWeiterEingaben geschrieben).</summary>
+    Public Property WelleEingabenSichtbar As Boolean
+
+    Private Sub setWelleEingaben(ByVal p_Anzeigen As Boolean)
+        Me.WelleEingabenSichtbar = p_Anzeigen
+    End Sub
+
+    ''' <summary>Eine Welleindeckung ist gewählt, wenn die Auswahl der Dacheindeckung (nur Wellentypen) einen Eintrag zeigt.</summary>
+    Private ReadOnly Property IstWelleindeckung As Boolean
+        Get
+            Return Me.comboDacheindeckung.SelectedItem IsNot Nothing
+        End Get
+    End Property
+
+    ''' <summary>Die Befestigung in der Hochsicke gehört zur Vollversion (ohne Lizenz nicht).</summary>
+    Private Function istHochsickeFreigeschaltet() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
 End Class
+
 

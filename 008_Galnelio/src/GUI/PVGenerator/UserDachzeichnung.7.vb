@@ -114,7 +114,7 @@ Partial Public Class UserDachZeichnung
 
         ' Clears existing messages before the new one is shown, so it appears alone.
         If resetVorhandene Then
-            ResetAlleStatusMeldungen()
+            ResetAllFehlermeldungen()
         End If
 
         Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, meldung)
