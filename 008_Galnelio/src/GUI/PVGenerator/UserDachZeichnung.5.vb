@@ -65,7 +65,7 @@ Partial Public Class UserDachZeichnung
     End Function
 
     Public Sub zeigeEigenschaftenAn()
-        Me.intelliDachEinheit.RoofElements.zeigeEigenschaften()
+        Me.intelliDachEinheit.RoofElements.zeigeEigenschaftenAn()
     End Sub
 
 #Region "EVENTHANDLER"
