@@ -248,9 +248,8 @@ Partial Public Class UserGeneratorDaten
         ByVal p_e As System.EventArgs)
 
 
-        ' The combo index is cast directly to Materialart, so the order of the combo items must
-        ' match the enum values.
-        Me.initBlechdicken(CType(Me.comboMaterialart.SelectedIndex, Materialart))
+        ' The selected entry is the Materialart whose sheet thicknesses are shown.
+        Me.initBlechdicken(CType(Me.comboMaterialart.SelectedItem, Materialart))
 
     End Sub
 

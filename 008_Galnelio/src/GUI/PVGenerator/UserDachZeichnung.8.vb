@@ -248,7 +248,7 @@ Partial Public Class UserDachZeichnung
         ' null message resets the whole channel, and a non-null message resets only that message.
         If showFehlermeldung Then
             If fehlermeldung IsNot Nothing Then
-                ShowFehlermeldung(fehlermeldung, showFehlermeldung, False)
+                Me.ShowFehlermeldung(fehlermeldung, showFehlermeldung, False)
             End If
         ElseIf fehlermeldung Is Nothing Then
             ' A negative channel ID means there is no channel, so nothing is reset.

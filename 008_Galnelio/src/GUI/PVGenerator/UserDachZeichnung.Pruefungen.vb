@@ -68,5 +68,13 @@ Partial Class UserDachZeichnung
         Me.AuslegungsBarAktiv = p_Aktiv
     End Sub
 
+    ''' <summary>Der Eintrag "neues Dach" des Kontextmenüs: nur mit statischem Modulfeld freigegeben.</summary>
+    Friend WithEvents contextMenu_NeuesDach As New System.Windows.Forms.ToolStripMenuItem
+
+    ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
+    Private Sub UpdateAll()
+        Me.Roof1.Refresh()
+    End Sub
+
 End Class
 End Namespace
