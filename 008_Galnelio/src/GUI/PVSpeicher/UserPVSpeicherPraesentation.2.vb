@@ -179,8 +179,8 @@ Namespace GUI.PVSpeicher
                 ' The handler is removed before it is added, so repeated calls never attach
                 ' SavePicture twice to the same button; removing a handler that is not attached
                 ' does nothing.
-                RemoveHandler DirectCast(Me.tlpPictureSave.Controls.Item("" & CStr(i)), UserpartSavePictureMitVorschau).btnPictureSave.Click, AddressOf Me.SavePicture
-                AddHandler DirectCast(Me.tlpPictureSave.Controls.Item("" & CStr(i)), UserpartSavePictureMitVorschau).btnPictureSave.Click, AddressOf Me.SavePicture
+                RemoveHandler DirectCast(Me.tlpPictureSave.Controls.Item("" & CStr(i)), UserpartSavePictureMitVorschau).pbVorschau.Click, AddressOf Me.SavePicture
+                AddHandler DirectCast(Me.tlpPictureSave.Controls.Item("" & CStr(i)), UserpartSavePictureMitVorschau).pbVorschau.Click, AddressOf Me.SavePicture
             Next
         End Sub
         Private Sub schreibePictureSaves(ByVal druckdatenEigeneSeiten As DruckdatenEigeneSeiten)
