@@ -8,4 +8,6 @@ Public Enum enumDachModus
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
     GRUNDFLAECHE
+    ''' <summary>Jede andere Ebene (die Prüfungen der Dachzeichnung in 008 fragen nach ihr).</summary>
+    SONSTIGE
 End Enum

@@ -90,10 +90,10 @@ Partial Public Class UserDachZeichnung
         ' Spacings are read in mm and passed in metres, e.g. 20 mm becomes 0.02. The True pair
         ' comes first, then the False pair, each as vertical then horizontal.
         StatikModulfelder = modulfeldAusDachzeichnung.erzeugeZusammenGefassteModulFelder(RoofComplete.RoofElements.ListePVModule,
-                                                                       daten.Gestellsystem.AbstandModuleVertikalLacgMM(True) / 1000,
-                                                                       daten.Gestellsystem.AbstandModuleHorizontalLacgMM(True) / 1000,
-                                                                       daten.Gestellsystem.AbstandModuleVertikalLacgMM(False) / 1000,
-                                                                       daten.Gestellsystem.AbstandModuleHorizontalLacgMM(False) / 1000,
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
                                                                        RoofComplete, gestellsystemhoehe)
     End Sub
 

@@ -71,6 +71,31 @@ Partial Class UserDachZeichnung
     ''' <summary>Der Eintrag "neues Dach" des Kontextmenüs: nur mit statischem Modulfeld freigegeben.</summary>
     Friend WithEvents contextMenu_NeuesDach As New System.Windows.Forms.ToolStripMenuItem
 
+    ''' <summary>Die Flachdach-Ausführung des gelegten Systems gilt, wenn das Dach der Zeichnung ein Flachdach ist.</summary>
+    Private Function PluginGestellIstFlachdach(ByVal p_Gestell As Object) As Boolean
+        Return Me.DatenDachzeichnung IsNot Nothing AndAlso Me.DatenDachzeichnung.istFlachDach(Me.DatenDachzeichnung.Dachart)
+    End Function
+
+    ''' <summary>Ein Blechdachsystem liegt, wenn das Dach der Zeichnung ein Trapezblechdach ist.</summary>
+    Private Function PluginGestellIstBlechdachsystem(ByVal p_Gestell As Object) As Boolean
+        Return Me.DatenDachzeichnung IsNot Nothing AndAlso Me.DatenDachzeichnung.IstTrapezblechdach
+    End Function
+
+    ''' <summary>
+    ''' Ob das gelegte System die Dachkonstruktion in seiner Logik beachtet und ob es eine doppelte Unterkonstruktion hat:
+    ''' gehaltene Werte, nein bis das System sie setzt.
+    ''' </summary>
+    Public Property DachkonstruktionLogikseitigBeachten As Boolean
+    Public Property GestellMitDoppelterUnterkonstruktion As Boolean
+
+    Private Function PluginDachkonstruktionLogikseitigBeachten(ByVal p_Daten As PVscout.Dachzeichnung.DatenDachzeichnung) As Boolean
+        Return Me.DachkonstruktionLogikseitigBeachten
+    End Function
+
+    Private Function PluginGestellDoppelteUnterkonstruktion(ByVal p_Gestell As Object) As Boolean
+        Return Me.GestellMitDoppelterUnterkonstruktion
+    End Function
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
