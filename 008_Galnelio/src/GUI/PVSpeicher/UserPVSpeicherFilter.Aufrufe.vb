@@ -59,5 +59,31 @@ Partial Public Class UserPVSpeicherFilter
         Me.filterNachPVSpeicherfilterAufGUI()
     End Sub
 
+    ''' <summary>Der Schieber der Speicherleistung (von/bis), unsichtbar angehängt; initSlider färbt ihn für Verwalter.</summary>
+    Friend WithEvents slider_PVSpeicherLeistung As New SchieberVonBis With {.Name = "slider_PVSpeicherLeistung", .Visible = False}
+
+    ''' <summary>Die Farben des Schiebers: die Farben der Schaltflächen des Programms.</summary>
+    Private Function getSliderHintergrundfarbe() As System.Drawing.Color
+        Return Global.Style.Color.Button.getButtonBackColor()
+    End Function
+
+    Private Function getSliderFarbe() As System.Drawing.Color
+        Return Global.Style.Color.Button.getButtonBackColorMouseEnter()
+    End Function
+
+End Class
+
+''' <summary>Ein Schieber für einen Bereich: je ein Regler für den unteren und den oberen Wert (aus den Aufrufern in UserPVSpeicherFilter geschrieben).</summary>
+Public Class SchieberVonBis
+    Inherits System.Windows.Forms.Panel
+
+    Public ReadOnly trackBarMin As New System.Windows.Forms.TrackBar With {.Name = "trackBarMin", .Dock = System.Windows.Forms.DockStyle.Top}
+    Public ReadOnly trackBarMax As New System.Windows.Forms.TrackBar With {.Name = "trackBarMax", .Dock = System.Windows.Forms.DockStyle.Top}
+
+    Public Sub New()
+        Me.Controls.Add(trackBarMax)
+        Me.Controls.Add(trackBarMin)
+    End Sub
+
 End Class
 End Namespace
