@@ -96,6 +96,11 @@ Partial Class UserDachZeichnung
         Return Me.GestellMitDoppelterUnterkonstruktion
     End Function
 
+    ''' <summary>Die Bedarfsliste, die die Modulfelder beim Legen des Gestells füllen, wird die Bedarfsliste der Zeichnung.</summary>
+    Private Sub uebernehmeBedarfsliste(ByVal p_Liste As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
+        Me.RoofComplete.Data.BedarfsListe = p_Liste
+    End Sub
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()

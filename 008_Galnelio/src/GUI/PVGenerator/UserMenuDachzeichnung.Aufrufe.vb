@@ -61,6 +61,24 @@ Partial Public Class UserMenuDachzeichnung
         p_Menue.Enabled = p_Aktiv
     End Sub
 
+    ''' <summary>Beim Aktivieren: Zurück und Vor folgen dem gemerkten Zustand des Verlaufs (setzeSichtbarkeitHistory).</summary>
+    Private Sub pruefeHistory(ByVal p_Menue As UserMenuDachzeichnung)
+        p_Menue.menuItemHistoryBack.Enabled = p_Menue.m_warHistoryBackAktiv
+        p_Menue.menuItemHistoryPre.Enabled = p_Menue.m_warHistoryPreAktiv
+    End Sub
+
+    ''' <summary>Beim Aktivieren: Einfügen geht nur, wenn zuvor ausgeschnitten oder kopiert wurde.</summary>
+    Private Sub pruefeZwischenablage(ByVal p_Menue As UserMenuDachzeichnung)
+        p_Menue.menuItemPaste.Enabled = p_Menue.m_zwischenablageVoll
+        p_Menue.menuToolPaste.Enabled = p_Menue.m_zwischenablageVoll
+        p_Menue.contextMenuDachzeichnungPaste.Enabled = p_Menue.m_zwischenablageVoll
+    End Sub
+
+    ''' <summary>Beim Aktivieren: die Statik neu zu berechnen bietet das Menü an, wenn sie ungültig ist.</summary>
+    Private Sub pruefeStatik(ByVal p_Menue As UserMenuDachzeichnung)
+        p_Menue.menuItemStatikBerechnen.Enabled = p_Menue.m_istStatikUngueltig
+    End Sub
+
     Private Sub setHinweis(ByVal p_Menue As UserMenuDachzeichnung, ByVal p_Text As String)
         p_Menue.HinweisText = p_Text
     End Sub
