@@ -101,6 +101,21 @@ Partial Class UserDachZeichnung
         Me.RoofComplete.Data.BedarfsListe = p_Liste
     End Sub
 
+    ''' <summary>Beim Zurücksetzen der Ansicht verlieren die Module ihre Fehlermarkierung (RoofElemente.ResetModulError).</summary>
+    Private Sub resetRoofComplete(ByVal p_RoofElements As Galnelio.Dachzeichnung.RoofElemente)
+        p_RoofElements.ResetModulError()
+    End Sub
+
+    ''' <summary>Beim Verlassen der Ansicht wird die Auswahl der Module aufgehoben (RoofElemente.DeselectAllSelectedModule).</summary>
+    Private Sub resetMarkersTyp(ByVal p_RoofElements As Galnelio.Dachzeichnung.RoofElemente)
+        p_RoofElements.DeselectAllSelectedModule()
+    End Sub
+
+    ''' <summary>Ein statisches Modulfeld liegt, wenn das Gestellsystem der Zeichnung ein Modulfeld (IModulFeld) ist, wie die Statik der Modulfelder es liest.</summary>
+    Private Function IsStatischesModul(ByVal p_dz As PVscout.Dachzeichnung.DatenDachzeichnung) As Boolean
+        Return p_dz IsNot Nothing AndAlso TypeOf p_dz.Gestellsystem Is Galnelio.Interface.Berechnung.IModulFeld
+    End Function
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
