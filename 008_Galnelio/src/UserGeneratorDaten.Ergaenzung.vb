@@ -192,6 +192,11 @@ Partial Public Class UserGeneratorDaten
         End Get
     End Property
 
+    ''' <summary>Beim Wechsel der Dachkonstruktion wird die Blechdicke der Giebelkante zurückgesetzt (leer).</summary>
+    Private Sub ResetDachgiebel()
+        Me.kantenDropdownGiebelActive.Text = String.Empty
+    End Sub
+
     ''' <summary>Die Befestigung in der Hochsicke gehört zur Vollversion (ohne Lizenz nicht).</summary>
     Private Function istHochsickeFreigeschaltet() As Boolean
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()

@@ -59,6 +59,20 @@ Partial Public Class UserPVSpeicherFilter
         Me.filterNachPVSpeicherfilterAufGUI()
     End Sub
 
+    ''' <summary>Ob das Projekt einen Lastgang hat, den die Auslegung des Speichers laden kann.</summary>
+    Private Function ladeLastgang() As Boolean
+        Return Not String.IsNullOrEmpty(g_projekt.Lastgangprofil)
+    End Function
+
+    ''' <summary>Zu wenig Überschuss: das Projekt hat keine PV-Leistung; zu wenig Verbrauch: es hat keinen Jahresverbrauch.</summary>
+    Private Function istUeberschussZuGering() As Boolean
+        Return g_projekt.GesamtNennleistungkWp <= 0
+    End Function
+
+    Private Function istVerbrauchZuGering() As Boolean
+        Return g_projekt.Jahresverbrauch <= 0
+    End Function
+
     ''' <summary>Der Schieber der Speicherleistung (von/bis), unsichtbar angehängt; initSlider färbt ihn für Verwalter.</summary>
     Friend WithEvents slider_PVSpeicherLeistung As New SchieberVonBis With {.Name = "slider_PVSpeicherLeistung", .Visible = False}
 
