@@ -71,7 +71,7 @@ Partial Public Class UserGeneratorDaten
 			numNeigung.Value = 0D
 			numNeigung.Increment = 5D
 
-			cmbDachkonstruktion.SelectedItem = Dachkonstruktion.SPARRENDACH
+			cmbDachkonstruktion.SelectedDachkonstruktion = Dachkonstruktion.SPARRENDACH
 			cmbDachkonstruktion.Enabled = False
 			tlpOptionOrientierung.Visible = False
 			picKreisbogen.Visible = False

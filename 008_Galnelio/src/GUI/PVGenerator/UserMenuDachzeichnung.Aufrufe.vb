@@ -53,6 +53,19 @@ Partial Public Class UserMenuDachzeichnung
         End Get
     End Property
 
+    ''' <summary>Titel, Bezeichnung und Dachzeichnung, mit denen das Menü zuletzt gezeigt wurde (ohne Dachzeichnung leer).</summary>
+    Public Property Titel As String
+    Public Property Bezeichnung As String
+    Public Property Dachzeichnung As Object
+
+    ''' <summary>Zeigt das Menü der Dachzeichnung mit Titel und Bezeichnung der gewählten Dachzeichnung (aus PVscout/ModPVscout.3 geschrieben).</summary>
+    Public Sub Anzeigen(ByVal p_Titel As String, ByVal p_Bezeichnung As String, ByVal p_Dachzeichnung As Object)
+        Me.Titel = p_Titel
+        Me.Bezeichnung = p_Bezeichnung
+        Me.Dachzeichnung = p_Dachzeichnung
+        Me.Visible = True
+    End Sub
+
     ''' <summary>Der Hinweistext des Menüs (beim Verlassen leer).</summary>
     Public Property HinweisText As String
 

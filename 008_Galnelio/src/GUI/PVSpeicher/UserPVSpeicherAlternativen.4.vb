@@ -117,14 +117,14 @@ Partial Public Class UserPVSpeicherAlternativen
                     Next
                     vListe.Add(modulListe)
 
-                    vListe.Add(ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.isCharge_to_DCSide()).ToString("0.00"))
+                    vListe.Add(ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()).ToString("0.00"))
                     vListe.Add(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getEnergieAnteilVerbrauch(True, True, ModPVscout.g_projekt.getSpeicher().isCharge_to_DCSide()).ToString("0.00"))
                     vListe.Add((Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getAnlagen_GroessenAkkukWh(True) / 1000).ToString("0.00"))
 
                     ' This column is added only when enabled, so the row length differs by one
                     ' between the two settings.
                     If ModPVscout.g_SettingsApplication.zeigeSpezifischenErtrag Then
-                        vListe.Add(ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.isCharge_to_DCSide()).ToString("0"))
+                        vListe.Add(ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()).ToString("0"))
                     End If
 
                     vListe.Add(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getSpeicherVerlusteGesamt(False).ToString("0"))
