@@ -41,7 +41,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 m_frmDialogVerbrauchAkkuPie.Width = 600
 
                 ' --> Piediagramm zeichnen
-                m_frmDialogVerbrauchAkkuPie.pbDiagram.BackgroundImage = zeichneVerbrauchAkkuPie(m_frmDialogVerbrauchAkkuPie.pbDiagram.Width - 20, m_frmDialogVerbrauchAkkuPie.pbDiagram.Height, m_KombinationMitAkkuList.getKombinationen(CInt(sender.Tag.Replace("Verbrauch_", String.Empty)) - 1), False)
+                m_frmDialogVerbrauchAkkuPie.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammEigenverbrauch(m_frmDialogVerbrauchAkkuPie.pbDiagram.Width - 20, m_frmDialogVerbrauchAkkuPie.pbDiagram.Height, m_KombinationMitAkkuList.getKombinationen(CInt(sender.Tag.Replace("Verbrauch_", String.Empty)) - 1), False)
                 m_frmDialogVerbrauchAkkuPie.pbDiagram.BackgroundImageLayout = ImageLayout.Center
                 m_frmDialogVerbrauchAkkuPie.Show()
             Else
