@@ -118,7 +118,7 @@ Namespace GUI.PVGenerator
 
             ' This stays ahead of the default and limit steps below, which read the m_ range
             ' fields.
-            Me.setzeXmlWerte(p_arrPVModulOriginal)
+            Me.setztMinimaleUndMaximaleWerte(p_arrPVModulOriginal)
 
             '-------------------------------------------------------------------------------
             'leere Felder mit den Standardwerten füllen
