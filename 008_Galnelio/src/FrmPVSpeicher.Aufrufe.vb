@@ -12,6 +12,11 @@ Partial Public Class FrmPVSpeicher
         Return ModLanguage.getLanguageStringStatic(83780)
     End Function
 
+    ''' <summary>Der angemeldete Benutzer des Rechners, der einen Speicher bearbeitet.</summary>
+    Private Function getAktuellerBenutzer() As String
+        Return System.Environment.UserName
+    End Function
+
     ''' <summary>Ein Speicher ohne ID ist neu und bekommt beim Speichern eine (buSave_Click).</summary>
     Private Function istNeuerPVSpeicher(ByVal p_PVSpeicher As Galnelio.Artikel.PvSpeicher) As Boolean
         Return p_PVSpeicher.ID = Guid.Empty

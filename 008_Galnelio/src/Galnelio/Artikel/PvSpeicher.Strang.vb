@@ -14,6 +14,9 @@ Namespace Galnelio.Artikel
         ''' <summary>Ein Erweiterungsmodul eines Speichers, das der Speicherfilter nicht fuer sich allein zeigt.</summary>
         Public Property IstErweiterungsmodul As Boolean
 
+        ''' <summary>Der Benutzer, der den Speicher zuletzt bearbeitet hat (der Speicherdialog setzt ihn beim Kopieren); gehaltener Wert.</summary>
+        Public Property Benutzer As String = String.Empty
+
     End Class
 
 End Namespace
