@@ -11,4 +11,6 @@ Public Enum enumDachModus
     ' Written from its callers (ModPVscout.58 g_dlgMain_RoofSelectedChanged): the roof is being edited.
     Bearbeiten
     none
+    ''' <summary>Jede andere Ebene (die Prüfungen der Dachzeichnung in 008 fragen nach ihr).</summary>
+    SONSTIGE
 End Enum
