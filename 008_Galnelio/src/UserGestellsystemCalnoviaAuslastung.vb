@@ -57,15 +57,15 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         ElseIf Gestellsystem.IGestellsystem IsNot Nothing AndAlso TypeOf Gestellsystem.IGestellsystem Is PVscout.Gestellsystem.Calnovia.FixZ Then
             Me.ComboBoxGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ
 
-            GewaehlterParameterFixZ = CType(CType(Gestellsystem.IGestellsystem, PVscout.Gestellsystem.Calnovia.FixZ).Kombinationsparameter, PVscout.Gestellsystem.Calnovia.FixZParameter)
-            Ueberstand = GewaehlterParameterFixZ.Ueberstand
+            GewaehlterParameterFixZ = CType(CType(Gestellsystem.IGestellsystem, PVscout.Gestellsystem.Calnovia.FixZ).FixZParameter, PVscout.Gestellsystem.Calnovia.FixZParameter)
+            Ueberstand = GewaehlterParameterFixZ.Einrueckabstand
             Me.UeberstandEinstellung.LabelWert.Text = Ueberstand.ToString()
             ' The track bar counts tenths above 20, so an overhang of 25.5 gives (25.5 - 20) * 10
             ' = 55.
             Me.UeberstandEinstellung.TrackBarWert.Value = CInt((Ueberstand - 20) * 10)
 
             ' Unterscheidung FixZ 7° oder FixZ 10°-15°
-            If GewaehlterParameterFixZ.System = PVscout.Gestellsystem.Calnovia.FixZParameter.System.FixZ7 Then
+            If GewaehlterParameterFixZ.GewaehltesSystem = PVscout.Gestellsystem.Calnovia.FixZParameter.System.FixZ7 Then
                 Me.ComboBoxTraegerprofil.SelectedItem = Calnovia.Typ.TraegerProfilArt.FIXZ7_OBEN
             Else
                 Me.ComboBoxTraegerprofil.SelectedItem = Calnovia.Typ.TraegerProfilArt.FIXZ15_OBEN

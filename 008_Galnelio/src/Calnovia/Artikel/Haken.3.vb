@@ -167,5 +167,27 @@ Namespace Calnovia.Artikel
 			b.m_StatikWerteTabelle = m_StatikWerteTabelle
 			Return b
 		End Function
+		' Aus den Aufrufern (Copy, Bildschirme): Stammdaten des Hakens, gehalten wie gesetzt.
+		Public Property Material As String
+		Public Property Oberflaeche As String
+		Public Property Bildname As String
+		Public Property Hakentyp As String
+		Public Property Dachart As Galnelio.Typ.Dachart
+		Public Property Ziegeltyp As String
+		Public Property IstRastermaß As Boolean
+		Public Property IstVerstaerkbar As Boolean
+		Public Property HalteschraubeMoeglich As Boolean
+		Public Property istMontagehaken As Boolean
+
+		' Aus den Aufrufern: ein Dachhaken ist ein Haken der Hakenfamilien (Standard, Rapid).
+		Public Function istDachhaken() As Boolean
+			Return istHakenStandard() OrElse istRapidHaken() OrElse istRapidHakenVertikal()
+		End Function
+
+		' Aus den Aufrufern: auf der Dacheindeckung befestigt sind Klemmen und Befestiger für Blech- und Flachdächer.
+		Public Function istAufDachEindeckung() As Boolean
+			Return istKlemme() OrElse istTrapez() OrElse istWelldach() OrElse istDoppelWelldach() OrElse istFlachdach()
+		End Function
+
 	End Class
 End Namespace

@@ -422,6 +422,9 @@ Namespace Calnovia.Artikel
             End Set
         End Property
 
+        ' Aus den Aufrufern: die Farbe der Klemme (passend zur Farbe des Gestellsystems gewählt).
+        Public Property Farbe As String
+
     End Class
 
 End Namespace

@@ -416,6 +416,31 @@ Namespace Calnovia.Artikel
 #End Region
 
 
+        ' Aus den Aufrufern (Übernahme in eine Galnelio-Schiene): Stammdaten der Schiene.
+        Public Property Groesse As String
+        Public Property Typ As String
+        Public Property Material As String
+        Public Property Breite_mm As Double
+
+        ' Aus den Aufrufern: Länge, Höhe und Gewicht aus den Profilwerten der Schiene.
+        Public ReadOnly Property Laenge_mm As Double
+            Get
+                Return Me.SchienenLaenge_mm
+            End Get
+        End Property
+
+        Public ReadOnly Property Hoehe_mm As Double
+            Get
+                Return CDbl(Me.Hoehe_m) * 1000
+            End Get
+        End Property
+
+        Public ReadOnly Property Gewicht_kg As Double
+            Get
+                Return Me.Gewicht_kgProM * CDbl(Me.Laenge_m)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

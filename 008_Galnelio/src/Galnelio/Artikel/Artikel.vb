@@ -34,6 +34,9 @@ Namespace Galnelio.Artikel
         Public Property Aktiv As Boolean = True
         ''' <summary>Schlüssel des XML-Elements der Brandoberfläche, dessen Kinder die Schienen in ihre eigenen Werte lesen.</summary>
         Public Const c_XML_ELEMENT_BRANDOBERFLAECHE As String = "c_XML_ELEMENT_BRANDOBERFLAECHE"
+        ' Aus den Aufrufern (Artikelbildschirme, Stücklisten): Bezeichnung und Beschreibung als Text.
+        Public Property Bezeichnung As String
+        Public Property Beschreibung As String
 
 
         ''' <summary>Die Bezeichnung in den Sprachen (die erste Beschreibung), wie die Importe sie setzen.</summary>

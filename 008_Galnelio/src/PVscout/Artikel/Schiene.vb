@@ -379,6 +379,32 @@ Namespace PVscout.Artikel
             End Set
         End Property
 
+        ' Aus den Aufrufern (Übernahme einer Calnovia-Schiene): Stammdaten der Schiene.
+        Public Property Groesse As String
+        Public Property Typ As String
+        Public Property Material As String
+        Public Property Gewicht_kg As Double
+        Public Property Laenge_mm As Double
+
+        ' Aus den Aufrufern: Breite und Höhe des Querschnitts in mm (B_mm, H_mm).
+        Public Property Breite_mm As Double
+            Get
+                Return Me.B_mm
+            End Get
+            Set(ByVal value As Double)
+                Me.B_mm = value
+            End Set
+        End Property
+
+        Public Property Hoehe_mm As Double
+            Get
+                Return Me.H_mm
+            End Get
+            Set(ByVal value As Double)
+                Me.H_mm = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

@@ -155,11 +155,11 @@ Namespace PVscout.BaseGestellsystem
                     ' Placeholders are {0} screw designation, {1} clamp system with " KT"
                     ' appended, and {2} hook description. Both texts are empty when there is no
                     ' screw or the hook is not a Haken.
-                    Output = String.Format(Loc.GetString("GestellsystemNameKlickTop"), dh, Me.Klemmsystem.ToString & " KT", hakenText)
+                    Output = String.Format(Galnelio.Sprache.Sprache.getText("GestellsystemNameKlickTop"), dh, Me.Klemmsystem.ToString & " KT", hakenText)
                 Else
                     ' Placeholders are {0} support height in mm, {1} screw designation and {2}
                     ' hook description.
-                    Output = String.Format(Loc.GetString("GestellsystemName"), Me.Stuetzenhoehe_mm, dh, hakenText)
+                    Output = String.Format(Galnelio.Sprache.Sprache.getText("GestellsystemName"), Me.Stuetzenhoehe_mm, dh, hakenText)
                 End If
                 Return Output
             End Get
@@ -302,7 +302,172 @@ Namespace PVscout.BaseGestellsystem
         Public Property ModuleAufPappe As Boolean
         Public Property AnzahlPfetten As Decimal
 
+#Region "Von den Aufrufern abgeleitet"
+        ' Die folgenden Mitglieder sind aus ihren Aufrufern geschrieben (Bildschirme, XML, Stückliste).
+        Public Property Bezeichnung As String
+        Public Property SchnittstelleStatik As System.Xml.Serialization.IXmlSerializable
+        Public Property Lastannahmen As System.Xml.Serialization.IXmlSerializable
+        Public Property Auflastberechnung As System.Xml.Serialization.IXmlSerializable
+        Public Property Druckspannungsfestigkeit_Nmm As Decimal
+        Public Property Stuetzenhoehe_mm As Decimal
+        Public Property Schraube As Global.Calnovia.Artikel.Schraube
+        Public Property Farbe As String
+        Public Property Schwarz As Boolean
+        Public Property Schneelastzuschlag_kg_m2 As Decimal
+        Public Property Windsogzuschlag_kg_m2 As Decimal
+        Public Property ZugabeAnStirnseiteVertikaleSchienen_mm As Decimal
+        Public Property ZugabeAnStirnseiteHorizontaleSchienen_mm As Decimal
+        Public Property AbstandBefestigungspunkteHorizontal_mm As Decimal
+        Public Property AbstandBefestigungspunkteVertikal_mm As Decimal
+        Public Property HakengroesseVorschrieben As Boolean
+        Public Property Gestellsystem As Galnelio.Typ.Gestellsystem
+        Public Property SchrauberVerwenden As Boolean
+        Public Property AnstellwinkelInGradOderSchienenhoeheInMm As Decimal
+        Public Property istOhneZubehoer As Boolean
+        Public Property istStandardSchienensystem As Boolean
+        Public Property istSpezialSchienensystem As Boolean
+        Public Property istAlternativSchienensystem As Boolean
+        Public Property mitQuerschiene As Boolean
+        Public Property Schienensystem As New SchienensystemArtikelnummern
+        Public Property HakenVerteilung As New Hakenverteilungsregel
+        Public Property QuerBL_Ausfuehrung As Boolean
+        Public Property Reihenabstand As Integer
+        Public Property Systemvariante As Integer
+        Public Property Gestellsystemnummer As Integer
+        Public Property Schienenlaenge As Decimal
+        Public Property Schienenverbinder As Boolean
+        Public Property GestellsystemLetzterEingabepunktIstVoreingestellterWert As Object
+        Public Property KeineDachhakenVorhanden As Boolean
+        Public Property DefaultInvertertraeger As Global.Calnovia.Typ.TraegerProfilArt
+        Public Property SchienenAusrichtungHorizontal As Decimal
+        Public Property DefaultDach2FixVerbindung As Global.Calnovia.Artikel.Artikel
+        Public Property Dachneigung As Decimal
+        Public Property BefestigungsabstandOptimieren As Boolean
+        Public Property SwSchienenProfilArt As Global.Calnovia.Typ.TraegerProfilArt
+        Public Property EndklammernAusführungMitErdung As Boolean
+        Public Property demo_24_SchlüsselbreiteSchrauben As Boolean
+        Public Property SchraubenartAlu As Global.Calnovia.Artikel.Schraube
+        Public Property Zusatzlast As Decimal
+        Public Property IstAluGrid As Boolean
+        Public Property Ueberdachung As Boolean
+        Public Property Ueberstand As Decimal
+        Public Property Halteschraube As Global.Calnovia.Artikel.Artikel
+
+        ' Aus den Aufrufern: die Neigung des Systems ist sein Anstellwinkel.
+        Public Property Neigung_grad As Integer
+            Get
+                Return Me.Anstellwinkel_grad
+            End Get
+            Set(ByVal value As Integer)
+                Me.Anstellwinkel_grad = value
+            End Set
+        End Property
+
+        ' Aus den Aufrufern: die Dacheindeckung, die getDacheindeckung liefert.
+        Public Property Dacheindeckung As Global.Calnovia.Typ.Befestigungsmittel
+            Get
+                Return m_CalnoviaDacheindeckung
+            End Get
+            Set(ByVal value As Global.Calnovia.Typ.Befestigungsmittel)
+                m_CalnoviaDacheindeckung = value
+            End Set
+        End Property
+
+        ' Aus den Aufrufern: die Montagerichtung der Module (quer oder hochkant).
+        Private m_Montagerichtung As Montagerichtung
+        Public Property Montagerichtung As Montagerichtung
+            Get
+                Return m_Montagerichtung
+            End Get
+            Set(ByVal value As Montagerichtung)
+                m_Montagerichtung = value
+            End Set
+        End Property
+
+        ' Aus den Aufrufern: quer montiert, wenn die Montagerichtung QUER ist.
+        Public ReadOnly Property IstQuer As Boolean
+            Get
+                Return m_Montagerichtung = Montagerichtung.QUER
+            End Get
+        End Property
+
+        Private Function istQuerMontage() As Boolean
+            Return Me.IstQuer
+        End Function
+
+        Private Shared Function IstQuerBL_Ausfuehrung(ByVal p_Calnovia As Calnovia) As Boolean
+            Return p_Calnovia.QuerBL_Ausfuehrung
+        End Function
+
+        ' Aus den Aufrufern: die Dachkonstruktion, die die Statik dem System gesetzt hat.
+        Private Function getDachkonstruktionFromStatik() As Galnelio.Typ.Dachkonstruktion
+            Return Me.Dachkonstruktion
+        End Function
+
+        ' Aus den Aufrufern: die Auslastungsansicht steht für Flachdächer bereit.
+        Private Function istAuslastungVerfuegbar() As Boolean
+            Return True
+        End Function
+
+        ' Aus den Aufrufern: Solo-Profile an der gesetzten TraegerProfilArt erkannt.
+        Private Function istSolo_05(ByVal p_Montagerichtung As Montagerichtung) As Boolean
+            Return Me.TraegerProfilArt IsNot Nothing AndAlso Me.TraegerProfilArt.Equals(Global.Calnovia.Typ.TraegerProfilArt.SOLO_05)
+        End Function
+
+        Private Function istSoloProfiPlus(ByVal p_Montagerichtung As Montagerichtung) As Boolean
+            Return Me.TraegerProfilArt IsNot Nothing AndAlso Me.TraegerProfilArt.Equals(Global.Calnovia.Typ.TraegerProfilArt.SOLO_PLUS)
+        End Function
+
+        ' Aus den Aufrufern: der Hahnentritt eines Moduls (Knotenabstand); ohne Daten keiner.
+        Private Function getHahnenTritt(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Hahnentritt
+            Return Nothing
+        End Function
+
+        Public Class Hahnentritt
+            Public Property ModulKnotenabstand_mm As Decimal
+        End Class
+
+        ' Aus den Aufrufern: die Artikelnummern des gewählten Schienensystems.
+        Public Class SchienensystemArtikelnummern
+            Public Property ArtikelnummerGrundschiene As String
+            Public Property ArtikelnummerQuerschiene As String
+            Public Property ArtikelnummerZuschnitt As String
+        End Class
+
+        ' Aus den Aufrufern: jede wievielte Dachkonstruktion einen Haken bekommt.
+        Public Class Hakenverteilungsregel
+            Public Property JedeXteDk As Integer = 1
+        End Class
+
+        ' Aus den Aufrufern: das Profil (Stange) zu einer TraegerProfilArt aus der Artikeldatenbank.
+        Public Class TraegerProfilPlugin
+            Public Shared Function getIProfilMitHoeheklasse(ByVal p_Art As Global.Calnovia.Typ.TraegerProfilArt) As Galnelio.Interface.Statik.IProfil
+                If p_Art Is Nothing Then Return Nothing
+                Return TryCast(ModPVscout.getArtikelAusDB(p_Art.ArtikelNummerStange4m), Galnelio.Interface.Statik.IProfil)
+            End Function
+        End Class
+
+        ' Aus den Aufrufern: Schrauben des Calnovia-Sortiments nach Artikelnummer.
+        Public Class MontagesystemManager
+            Public Shared Function AlleSchrauben(ByVal p_Artikelnummer As String) As Global.Calnovia.Artikel.Schraube
+                Return TryCast(ModPVscout.getArtikelAusDB(p_Artikelnummer), Global.Calnovia.Artikel.Schraube)
+            End Function
+        End Class
+
+        ' Aus den Aufrufern: welche Module das System trägt (nur bei Auswahl der Modulorientierung).
+        Public Enum ModulTyp
+            Hochkant
+            Quer
+        End Enum
+#End Region
+
     End Class
+
+    ' Aus den Aufrufern: die Montagerichtung eines Calnovia-Systems.
+    Public Enum Montagerichtung
+        QUER
+        HOCH
+    End Enum
 
 
 End Namespace

@@ -32,11 +32,11 @@ Partial Public Class Calnovia
 
         ElseIf p_PVModul.Modulrahmen = PVModulrahmen.RAHMEN Then
 
-            If CDec(p_PVModul.DickeMitKlammer_mm) < 35 Then
+            If CDec(p_PVModul.Dicke_mm) < 35 Then
 
                 Return ModPVscout.getArtikelAusDB(340174)
 
-            ElseIf CDec(p_PVModul.DickeMitKlammer_mm) < 46 Then
+            ElseIf CDec(p_PVModul.Dicke_mm) < 46 Then
                 ' Without middle clamps the same article serves both the 35 to 46 mm and the 46 to
                 ' 51 mm ranges.
                 If p_AnzahlMittelklemmen = 0 Then
@@ -45,7 +45,7 @@ Partial Public Class Calnovia
                     Return ModPVscout.getArtikelAusDB(340150)
                 End If
 
-            ElseIf CDec(p_PVModul.DickeMitKlammer_mm) < 51 Then
+            ElseIf CDec(p_PVModul.Dicke_mm) < 51 Then
                 If p_AnzahlMittelklemmen = 0 Then
                     Return ModPVscout.getArtikelAusDB(340222)
                 Else

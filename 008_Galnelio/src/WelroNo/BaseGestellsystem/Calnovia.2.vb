@@ -16,7 +16,7 @@ Partial Public Class Calnovia
             ' The first clamp that passes every filter is returned. The order of clamps in the
             ' database decides the choice when several would fit.
             For Each gefundeneKlemme In ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()
-                If Me.RapidKlemmen Then
+                If Me.RapidKlemmeVerwenden Then
                     If Not gefundeneKlemme.KlemmenArt = Galnelio.Typ.KlemmenArt.ENDKLEMME Then Continue For
                     If Not gefundeneKlemme.Klemmsystem = Global.Calnovia.Typ.Klemmsystem.RAPID Then Continue For
                 Else
@@ -94,7 +94,7 @@ Partial Public Class Calnovia
 
         If p_PVModul.Modulrahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
             For Each gefundeneKlemme In ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()
-                If Me.RapidKlemmen Then
+                If Me.RapidKlemmeVerwenden Then
                     If Not gefundeneKlemme.KlemmenArt = Galnelio.Typ.KlemmenArt.MITTELKLEMME Then Continue For
                     If Not gefundeneKlemme.Klemmsystem = Global.Calnovia.Typ.Klemmsystem.RAPID Then Continue For
                 Else

@@ -256,7 +256,7 @@ Namespace PVscout.BaseGestellsystem
             If TypeOf Me.Dachhaken Is Global.Calnovia.Artikel.Haken Then
                 ' A mounting hook counts as fastened on the covering whatever istAufDachEindeckung
                 ' says.
-                If Me.Dachhaken.istAufDachEindeckung OrElse DirectCast(Me.Dachhaken, Global.Calnovia.Artikel.Haken).istMontagehaken Then
+                If DirectCast(Me.Dachhaken, Global.Calnovia.Artikel.Haken).istAufDachEindeckung OrElse DirectCast(Me.Dachhaken, Global.Calnovia.Artikel.Haken).istMontagehaken Then
                     Return True
                 Else
                     Return False

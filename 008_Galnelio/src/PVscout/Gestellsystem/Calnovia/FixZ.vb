@@ -784,5 +784,12 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
 
 #End Region
 
+    ' Aus den Aufrufern: die Kraglänge des dritten Hakens in mm (der Kragarm des Systems).
+    Public ReadOnly Property Haken3Kraglaenge_mm As Decimal
+        Get
+            Return Me.KragarmEindimensional_m * 1000D
+        End Get
+    End Property
+
 End Class
 End Namespace

@@ -649,6 +649,13 @@ Namespace PVscout.Gestellsystem.Calnovia
 
 #End Region
 
+        ' Aus den Aufrufern: die Kraglänge des ersten Hakens in mm (der Kragarm des Systems).
+        Public ReadOnly Property Haken1Kraglaenge_mm As Decimal
+            Get
+                Return Me.KragarmEindimensional_m * 1000D
+            End Get
+        End Property
+
     End Class
 
 End Namespace
