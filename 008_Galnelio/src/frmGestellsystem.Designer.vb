@@ -29,6 +29,12 @@ Partial Class FrmGestellsystem
         Me.numSonnenEinfallwinkel_grad = New Galnelio.Controls.NumericUpDown()
         Me.comboGestellsystemHersteller = New Galnelio.Controls.ComboBoxLanguage()
         Me.labGestellsystemHersteller = New Galnelio.Controls.LabelLanguage()
+        Me.SchraubenlaengeNumericUpDown = New Galnelio.Controls.NumericUpDown()
+        Me.nudAnzahlReihen = New Galnelio.Controls.NumericUpDown()
+        Me.nudAusrichtung = New Galnelio.Controls.NumericUpDown()
+        Me.numPV1LageDaecher = New Galnelio.Controls.NumericUpDown()
+        Me.uneReihenabstand = New Galnelio.Controls.NumericUpDown()
+        Me.tb_Anstellwinkel = New System.Windows.Forms.TextBox()
         Me.pGestellsystemHersteller.SuspendLayout()
         CType(Me.numSonnenEinfallwinkel_grad, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -119,6 +125,46 @@ Partial Class FrmGestellsystem
         Me.labGestellsystemHersteller.Text = ""
         Me.labGestellsystemHersteller.TextKey = "GESTELLSYSTEM"
         '
+        '
+        ' Eingaben, die die Bildschirme der Hersteller lesen (aus den Aufrufern); ausgeblendet und gesperrt, bis ein System sie braucht.
+        '
+        Me.SchraubenlaengeNumericUpDown.Location = New System.Drawing.Point(6, 60)
+        Me.SchraubenlaengeNumericUpDown.Name = "SchraubenlaengeNumericUpDown"
+        Me.SchraubenlaengeNumericUpDown.Size = New System.Drawing.Size(41, 21)
+        Me.SchraubenlaengeNumericUpDown.Visible = False
+        Me.SchraubenlaengeNumericUpDown.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.SchraubenlaengeNumericUpDown)
+        Me.nudAnzahlReihen.Location = New System.Drawing.Point(56, 60)
+        Me.nudAnzahlReihen.Name = "nudAnzahlReihen"
+        Me.nudAnzahlReihen.Size = New System.Drawing.Size(41, 21)
+        Me.nudAnzahlReihen.Visible = False
+        Me.nudAnzahlReihen.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.nudAnzahlReihen)
+        Me.nudAusrichtung.Location = New System.Drawing.Point(106, 60)
+        Me.nudAusrichtung.Name = "nudAusrichtung"
+        Me.nudAusrichtung.Size = New System.Drawing.Size(41, 21)
+        Me.nudAusrichtung.Visible = False
+        Me.nudAusrichtung.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.nudAusrichtung)
+        Me.numPV1LageDaecher.Location = New System.Drawing.Point(156, 60)
+        Me.numPV1LageDaecher.Name = "numPV1LageDaecher"
+        Me.numPV1LageDaecher.Size = New System.Drawing.Size(41, 21)
+        Me.numPV1LageDaecher.Visible = False
+        Me.numPV1LageDaecher.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.numPV1LageDaecher)
+        Me.uneReihenabstand.Location = New System.Drawing.Point(206, 60)
+        Me.uneReihenabstand.Name = "uneReihenabstand"
+        Me.uneReihenabstand.Size = New System.Drawing.Size(41, 21)
+        Me.uneReihenabstand.Visible = False
+        Me.uneReihenabstand.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.uneReihenabstand)
+        Me.tb_Anstellwinkel.Location = New System.Drawing.Point(256, 60)
+        Me.tb_Anstellwinkel.Name = "tb_Anstellwinkel"
+        Me.tb_Anstellwinkel.Size = New System.Drawing.Size(41, 21)
+        Me.tb_Anstellwinkel.Visible = False
+        Me.tb_Anstellwinkel.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.tb_Anstellwinkel)
+        '
         'FrmGestellsystem
         '
         Me.BackGroundColor = Style.Color.Allgemein.getDefaultBackColor
@@ -140,4 +186,10 @@ Partial Class FrmGestellsystem
     Friend WithEvents labSonnenEinfallwinkel As Galnelio.Controls.LabelLanguage
     Friend WithEvents numSonnenEinfallwinkel_grad As Galnelio.Controls.NumericUpDown
     Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents SchraubenlaengeNumericUpDown As Galnelio.Controls.NumericUpDown
+    Friend WithEvents nudAnzahlReihen As Galnelio.Controls.NumericUpDown
+    Friend WithEvents nudAusrichtung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numPV1LageDaecher As Galnelio.Controls.NumericUpDown
+    Friend WithEvents uneReihenabstand As Galnelio.Controls.NumericUpDown
+    Friend WithEvents tb_Anstellwinkel As System.Windows.Forms.TextBox
 End Class

@@ -130,7 +130,6 @@ Namespace Calnovia.Artikel
 			b.Einheit = Me.Einheit
 			b.Verpackungseinheit = Me.Verpackungseinheit
 			b.Bildname = Me.Bildname
-			b.Hakentyp = Me.Hakentyp
 			b.Dachart = Me.Dachart
 			b.Ziegeltyp = Me.Ziegeltyp
 			b.Aktiv = Me.Aktiv
@@ -171,7 +170,6 @@ Namespace Calnovia.Artikel
 		Public Property Material As String
 		Public Property Oberflaeche As String
 		Public Property Bildname As String
-		Public Property Hakentyp As String
 		Public Property Dachart As Galnelio.Typ.Dachart
 		Public Property Ziegeltyp As String
 		Public Property IstRastermaß As Boolean

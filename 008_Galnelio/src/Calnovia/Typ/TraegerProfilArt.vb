@@ -391,5 +391,12 @@ Partial Public Class TraegerProfilArt
         ' type.
         Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("ProfiFuss")
     End Function
+    ' Aus den Aufrufern: ein Sonderfall des Profils mit eigener Schiene; ohne Sonderfall ist Schiene Nothing.
+    Public Class SonderfallDaten
+        Public Property Schiene As Global.Calnovia.Artikel.Schiene
+    End Class
+
+    Public Property Sonderfall As New SonderfallDaten
+
 End Class
 End Namespace

@@ -405,6 +405,15 @@ Namespace PVscout.Artikel
             End Set
         End Property
 
+        ' Aus den Aufrufern (Übernahme einer RALLATIX-Schiene): weitere Stammdaten.
+        Public Property Materialnummer As String
+        Public Property Bruttogewicht_in_kg As Double
+        Public Property Nettogewicht_in_kg As Double
+        Public Property Masseinheit As String
+        Public Property Artikeltyp As String
+        Public Property ProfilTyp As String
+        Public Property Schienentyp As Object
+
     End Class
 
 End Namespace

@@ -447,21 +447,15 @@ Namespace PVscout.BaseGestellsystem
             End Function
         End Class
 
-        ' Aus den Aufrufern: Schrauben des Calnovia-Sortiments nach Artikelnummer.
-        Public Class MontagesystemManager
-            Public Shared Function AlleSchrauben(ByVal p_Artikelnummer As String) As Global.Calnovia.Artikel.Schraube
-                Return TryCast(ModPVscout.getArtikelAusDB(p_Artikelnummer), Global.Calnovia.Artikel.Schraube)
-            End Function
-        End Class
-
-        ' Aus den Aufrufern: welche Module das System trägt (nur bei Auswahl der Modulorientierung).
-        Public Enum ModulTyp
-            Hochkant
-            Quer
-        End Enum
 #End Region
 
     End Class
+
+    ' Aus den Aufrufern: welche Module ein System trägt (nur bei Auswahl der Modulorientierung).
+    Public Enum ModulTyp
+        Hochkant
+        Quer
+    End Enum
 
     ' Aus den Aufrufern: die Montagerichtung eines Calnovia-Systems.
     Public Enum Montagerichtung

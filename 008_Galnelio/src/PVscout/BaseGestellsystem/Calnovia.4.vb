@@ -108,7 +108,7 @@ Partial Public Class Calnovia
 
         For Each modulfeld In p_DatenDachzeichnung.ListeModulfelder
             If modulfeld.mitSicherheitsHaken Then
-                anzahl += (modulfeld.AnzahlReihen - 1) * modulfeld.AnzahlSpalten
+                anzahl += (modulfeld.AnzahlZeilen - 1) * modulfeld.AnzahlSpalten
             End If
         Next
 

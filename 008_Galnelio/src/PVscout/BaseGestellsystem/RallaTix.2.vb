@@ -303,6 +303,53 @@ Namespace PVscout.BaseGestellsystem
 
 #End Region
 
+#Region "Von den Aufrufern abgeleitet"
+        ' Die folgenden Mitglieder sind aus ihren Aufrufern geschrieben.
+        Public Property istHerstellerImNamen As Boolean
+        Public Property NurGrundschiene As Boolean
+        Public Property SchienenHorizontal As Boolean
+        Public Property ProduktDatenblattURL As String
+
+        ' Aus den Aufrufern: Standardsystem setzen = die allgemeingültigen Standardwerte.
+        Public Sub setzeStandardGestellsystem(ByVal p_Index As Integer)
+            Me.setzeStandardWerteFuerAllgemein()
+        End Sub
+
+        ' Aus den Aufrufern: der Modulabstand, den das Klemmsystem vorgibt.
+        Private Shared Function getAbstand(ByVal p_Klemmsystem As Global.RALLATIX.Typ.Klemmsystem) As Single
+            Return p_Klemmsystem.SpaltZwischenDenModulen_mm
+        End Function
+
+        ' Aus den Aufrufern: die Dachkonstruktion der Seite, auf der das System liegt.
+        Public ReadOnly Property ParentPage As Galnelio.Typ.Dachkonstruktion
+            Get
+                Return Me.Dachkonstruktion
+            End Get
+        End Property
+
+        ' Aus den Aufrufern: die Rahmenhöhe des Moduls in mm (nach ihr richtet sich die Inbusschraube).
+        Private Shared Function PVModulbreite(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
+            Return CSng(p_PVModul.Dicke_mm)
+        End Function
+
+        Private Shared Function PVModulbreite(ByVal p_Koordinaten As ROKoordinaten) As Single
+            Return p_Koordinaten.Modulbreite_mm
+        End Function
+
+        Private Shared Function istModulhoeheUnbekannt(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean
+            Return p_PVModul.Dicke_mm <= 0
+        End Function
+
+        ' Aus den Aufrufern: die Rastermaße eines Moduls am Gestell; ohne Daten keine.
+        Public Function getROKoordinaten(ByVal p_PVModul As Galnelio.Artikel.PVModul) As ROKoordinaten
+            Return Nothing
+        End Function
+
+        Public Class ROKoordinaten
+            Public Property Modulbreite_mm As Single
+        End Class
+#End Region
+
     End Class
 
 End Namespace

@@ -190,7 +190,7 @@ Partial Public Class RallaTix
         Dim sicherheitsHaken As Integer = 0
         For Each modulfeld As Modulfield In p_DatenDachzeichnung.ListeModulfelder
             If modulfeld.IstSatteldach Then
-                sicherheitsHaken += (modulfeld.PanelsInHeight - 1) * modulfeld.PanelsInWidth 'on all with extra mounting site in the height per mounting area
+                sicherheitsHaken += (modulfeld.AnzahlZeilen - 1) * modulfeld.AnzahlSpalten 'on all with extra mounting site in the height per mounting area
             End If
         Next
         Return sicherheitsHaken

@@ -264,5 +264,13 @@ Partial Public Class Schiene
 
 #End Region
 
+    ' Aus den Aufrufern (Übernahme in eine Galnelio-Schiene): Stammdaten der Schiene, gehalten wie gesetzt.
+    Public Property Materialnummer As String
+    Public Property Bruttogewicht_in_kg As Double
+    Public Property Nettogewicht_in_kg As Double
+    Public Property Masseinheit As String
+    Public Property Artikeltyp As String
+    Public Property ProfilTyp As String
+
 End Class
 End Namespace
