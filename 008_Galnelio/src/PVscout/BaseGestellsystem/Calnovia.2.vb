@@ -352,6 +352,7 @@ Namespace PVscout.BaseGestellsystem
         Public Property Ueberdachung As Boolean
         Public Property Ueberstand As Decimal
         Public Property Halteschraube As Global.Calnovia.Artikel.Artikel
+        Public Property Gestelltyp As String
 
         ' Aus den Aufrufern: die Neigung des Systems ist sein Anstellwinkel.
         Public Property Neigung_grad As Integer

@@ -388,5 +388,26 @@ Partial Public Class Obrotor
     End Property
 
 #End Region
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Werte sind aus ihren Aufrufern (Bildschirm UserGestellsystemObrotor) geschrieben und werden gehalten wie gesetzt.
+    Public Property Trapezprofil As Object
+    Public Property Profil As Object
+    Public Property Windleitblech As Boolean
+    Public Property Rueckwand As Boolean
+    Public Property Seitenblech As Boolean
+    Public Property Kabelkanal As Boolean
+    Public Property EigeneWerte As Galnelio.Typ.Entscheidung
+    Public Property Schienenlaenge As Double
+    Public Property Schienenabstand As Double
+    Public Property Stuetzenabstand As Double
+    Public Property Stuetzenhoehe As Double
+    Public Property DachausstiegHoehe As Double
+    Public Property DachausstiegAbstand As Double
+    Public Property Randabstand As Double
+    Public Property Eckabstand As Double
+    Public Property Reihenanzahl As Integer
+    Public Property IsE_Modul_Montage As Boolean
+#End Region
+
 End Class
 End Namespace

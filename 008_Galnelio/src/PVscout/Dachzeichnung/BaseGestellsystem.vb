@@ -434,5 +434,12 @@ LBL_EXIT:
         Public Overrides Function ToString() As String
             Return GestellsystemHersteller
         End Function
+        ' Aus den Aufrufern: der Neigungswinkel des Systems ist sein Anstellwinkel.
+        Public ReadOnly Property Neigungswinkel As Integer
+            Get
+                Return Me.Anstellwinkel_grad
+            End Get
+        End Property
+
     End Class
 End Namespace

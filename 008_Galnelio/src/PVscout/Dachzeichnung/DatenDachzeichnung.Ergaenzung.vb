@@ -888,6 +888,13 @@ Namespace PVscout.Dachzeichnung
 
 #End Region
 
+#Region "Von den Aufrufern abgeleitet (herst13)"
+        ' Aus den Aufrufern (Calnovia-Bildschirme): Vorgaben des Dachs für erzeugeIGestellsystem, gehalten wie gesetzt.
+        Public Property DachneigungBeruecksichtigen As Boolean
+        Public Property Hemmwinkel As Decimal
+        Public Property Integer2 As Integer
+#End Region
+
     End Class
 
 End Namespace
