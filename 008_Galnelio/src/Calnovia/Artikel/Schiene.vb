@@ -418,7 +418,6 @@ Namespace Calnovia.Artikel
 
         ' Aus den Aufrufern (Übernahme in eine Galnelio-Schiene): Stammdaten der Schiene.
         Public Property Groesse As String
-        Public Property Typ As String
         Public Property Material As String
         Public Property Breite_mm As Double
 

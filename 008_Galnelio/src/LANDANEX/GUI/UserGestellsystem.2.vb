@@ -127,7 +127,7 @@ Partial Public Class UserGestellsystem
         If gS.GestellsystemBasis IsNot Nothing Then
             ' If the base is not a LANDANEX base, both short-rail checkboxes keep their current
             ' state.
-            vGS = TryCast(p_Gestellsystem.GestellsystemBasis, LANDANEX.Gestellsystem.Basis)
+            vGS = TryCast(gS.GestellsystemBasis, LANDANEX.Gestellsystem.Basis)
 
             If Not vGS Is Nothing Then
                 '0 Grund-/Trägerschiene kurz/lang

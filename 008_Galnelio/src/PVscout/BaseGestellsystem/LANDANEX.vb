@@ -564,5 +564,39 @@ Public Class LANDANEX
 
     End Function
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Aus den Aufrufern (Bildschirm LANDANEX): die Art der Aufständerung folgt der gewählten Variante.
+    Public ReadOnly Property SuedAufstaenderung As Boolean
+        Get
+            Return TypeOf MyBase.IGestellsystem Is Global.LANDANEX.Gestellsystem.FlexSuedAufstaenderung
+        End Get
+    End Property
+
+    Public ReadOnly Property Ostwestaufstaenderung As Boolean
+        Get
+            Return TypeOf MyBase.IGestellsystem Is Global.LANDANEX.Gestellsystem.FlexOstWestAufstaenderung
+        End Get
+    End Property
+
+    ' Aus den Aufrufern: der Aufständerungswinkel der Variante in Grad (0 ohne Variante).
+    Public ReadOnly Property Aufstaenderung As Integer
+        Get
+            If MyBase.IGestellsystem Is Nothing Then Return 0
+            Return CInt(MyBase.IGestellsystem.Aufstaenderungswinkel_Grad)
+        End Get
+    End Property
+
+    ' Aus den Aufrufern: die LANDANEX-Basis der Variante, Nothing ohne Variante.
+    Public ReadOnly Property GestellsystemBasis As Global.LANDANEX.Gestellsystem.Basis
+        Get
+            Return TryCast(MyBase.IGestellsystem, Global.LANDANEX.Gestellsystem.Basis)
+        End Get
+    End Property
+
+    ' Aus den Aufrufern: die gewählte Schiene und ob sie doppelt gelegt wird, gehalten wie gesetzt.
+    Public Property SchieneDoppelt As Boolean
+    Public Property Schiene As Global.LANDANEX.Artikel.Artikel
+#End Region
+
 End Class
 End Namespace

@@ -436,5 +436,36 @@ Namespace PVscout.BaseGestellsystem
         End Sub
 
 #End Region
+#Region "Von den Aufrufern abgeleitet"
+        ' Aus den Aufrufern (Bildschirm Lanvotra): die Eingaben des Systems, gehalten wie gesetzt.
+        Public Property GestellsystemVariante As Integer
+        Public Property AnzahlReihen As Integer
+        Public Property IstPlan As Boolean
+        Public Property SchienentypEinlagig As Global.Lanvotra.Typ.Schienentyp
+        Public Property SchienentypZweilagig As Global.Lanvotra.Typ.Schienentyp
+        Public Property Horizontalschnitt As Boolean
+        Public Property Befestigungselement As Global.Lanvotra.Artikel.Artikel
+        Public Property AnzahlBelegteMontageflaechen As Integer
+        Public Property DichtfahnenLaenge_mm As Double
+        Public Property ReservekraftBerechnung As Boolean
+
+        ' Aus den Aufrufern: setzt die Befestigungssysteme aus den Eingaben des Bildschirms; das System
+        ' selbst erzeugt erzeugeIGestellsystem (Modulträger = Schienentyp, Grundträger = Schienentyp für die Auflast).
+        Public Sub setzeBefestigungsSysteme(ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_modul As Galnelio.Artikel.PVModul,
+                                            ByVal p_Winddruck_kN_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_m2 As Decimal, ByVal p_Neigung_Grad As Decimal,
+                                            ByVal p_AnzahlBelegteMontageflaechen As Integer, ByVal p_DichtfahnenLaenge_mm As Double,
+                                            ByVal p_Haken As Global.Lanvotra.Artikel.Haken, ByVal p_Schraube As Global.Lanvotra.Artikel.Schraube,
+                                            ByVal p_ReservekraftBerechnung As Boolean, ByVal p_Schienentyp As Global.Lanvotra.Typ.Schienentyp,
+                                            ByVal p_SchienentypAuflast As Global.Lanvotra.Typ.Schienentyp, ByVal p_Eloxiert As Boolean,
+                                            ByVal p_BfmTrapez As Global.Lanvotra.Typ.BefestigungselementBfmTrapez, ByVal p_Set As Boolean)
+            Me.AnzahlBelegteMontageflaechen = p_AnzahlBelegteMontageflaechen
+            Me.DichtfahnenLaenge_mm = p_DichtfahnenLaenge_mm
+            Me.ReservekraftBerechnung = p_ReservekraftBerechnung
+            Me.erzeugeIGestellsystem(p_Art, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, Me.Dachkonstruktion,
+                                     p_BfmTrapez IsNot Nothing, p_Haken, p_Schraube, p_Schraube IsNot Nothing, p_Schienentyp, p_SchienentypAuflast,
+                                     p_Eloxiert, p_BfmTrapez, p_Set)
+        End Sub
+#End Region
+
     End Class
 End Namespace

@@ -438,5 +438,15 @@ Public Class Welvotia
 #End Region
 
 #End Region
+        ' Aus den Aufrufern (Bildschirm GarleRen): die Eingaben des Systems, gehalten wie gesetzt.
+        Public Property Schindelverschnitt As Decimal
+        Public Property Lattenabstand As Decimal
+        Public Property Ueberdeckung As Decimal
+        Public Property AbstandOben As Decimal
+        Public Property AbstandUnten As Decimal
+        Public Property AbstandSeitlich As Decimal
+        Public Property VerblechungSeitlich As Boolean
+        Public Property Befestigungsart As String = ""
+
 End Class
 End Namespace

@@ -698,5 +698,8 @@ Namespace PVscout.BaseGestellsystem
         End Sub
 #End Region
 
+        ' Aus den Aufrufern (Bildschirm Zenlalio): der gewählte Reihenabstand in mm, gehalten wie gesetzt.
+        Public Property Abstand As Double
+
     End Class
 End Namespace

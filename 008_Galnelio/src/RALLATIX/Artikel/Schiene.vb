@@ -272,5 +272,14 @@ Partial Public Class Schiene
     Public Property Artikeltyp As String
     Public Property ProfilTyp As String
 
+    ' Aus den Aufrufern: Länge (die Schienenlänge), Breite und Höhe des Querschnitts in mm.
+    Public ReadOnly Property Laenge_mm As Double
+        Get
+            Return Me.SchienenLaenge_mm
+        End Get
+    End Property
+    Public Property Breite_mm As Double
+    Public Property Hoehe_mm As Double
+
 End Class
 End Namespace

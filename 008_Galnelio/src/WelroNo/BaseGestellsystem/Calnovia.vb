@@ -307,7 +307,7 @@ Namespace PVscout.BaseGestellsystem
             vsSchiene.Groesse = p.Groesse
             vsSchiene.Preis = p.Preis
             vsSchiene.Bezeichnung = p.Bezeichnung
-            vsSchiene.Typ = p.Typ
+            vsSchiene.Typ = If(p.Schienentyp Is Nothing, "", p.Schienentyp.ToString)
             vsSchiene.Hersteller = p.Hersteller
             vsSchiene.Beschreibung = p.Beschreibung
             vsSchiene.Gewicht_kg = p.Gewicht_kg

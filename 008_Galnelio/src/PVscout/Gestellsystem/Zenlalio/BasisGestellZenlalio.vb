@@ -1094,6 +1094,22 @@ Namespace PVscout.Gestellsystem.Zenlalio
         End Function
 #End Region
 
+        ' Aus den Aufrufern (Bildschirm Zenlalio): Aufständerungswinkel und Gesamthöhe der Aufständerung.
+        Public ReadOnly Property Aufstaenderung As Decimal
+            Get
+                Return Me.Aufstaenderungswinkel_Grad
+            End Get
+        End Property
+
+        Public ReadOnly Property Hoehe As Double
+            Get
+                Return Me.GesamtHoehe_mm
+            End Get
+        End Property
+
+        ' Aus den Aufrufern: ob die Aufständerung eine Rückwand bekommt, gehalten wie gesetzt.
+        Public Property MitRueckwand As Boolean
+
     End Class
 
 End Namespace
