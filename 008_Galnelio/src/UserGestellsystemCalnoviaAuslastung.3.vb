@@ -137,7 +137,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                              sp, sb, hemmwinkel, eigentragendeKonstruktion,
                               CType(getAktuellesDach().Dachkonstruktion, Galnelio.Typ.Dachkonstruktion),
                               getAktuellesDach().DachneigungBeruecksichtigen, getAktuellesDach().Hemmwinkel,
-                              CType(Me.UserFixZParameter.Parameter, PVscout.Gestellsystem.Calnovia.FixZParameter))
+                              CType(Me.userFixZKonfiguration.FixZParameter, PVscout.Gestellsystem.Calnovia.FixZParameter))
 
             Case Else
                 g.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, pv,
@@ -269,5 +269,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
 
 #End Region
+
+    ' Aus den Aufrufern: der Hemmwinkel des Dachs.
+    Private Function getHemmwinkel(ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung) As Double
+        Return CDbl(p_Dach.Hemmwinkel)
+    End Function
 
 End Class

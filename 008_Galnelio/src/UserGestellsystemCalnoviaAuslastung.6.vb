@@ -18,7 +18,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         ' A unit suffix is added only for the two-layer system when the drawing does not use
         ' static module fields. Otherwise l_einheit stays empty and the headers get no suffix.
         If CType(Me.comboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.CALNOVIA_ZWEILAGIG AndAlso _
-           Not CType(NavigationManager.Instance.MainFrame, UserMainFrame).userDachZeichnung1.StatikModulfelder Then
+           Not ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.StatikModulfelder.Count > 0 Then
             ' Items(0) of lvHaken must exist and carry a Haken tag, or this throws. The unit
             ' depends on whether that first entry counts as a hook and on which of the two rail
             ' lists is built.
@@ -91,7 +91,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Me.lbl_modul_klemmen_spannmittel_hersteller.Text = l_klemmsystem.Spannmittel.ToString()
             End If
         Catch ex As Exception
-            LOG.WriteLogFile("" & ex.Message & "" & ex.StackTrace)
+            Galnelio.Log.Log.Add("" & ex.Message & "" & ex.StackTrace)
             ' On any failure the picture is hidden and the fields are disabled, but their old text
             ' stays.
             Me.pictureBox_ModulKlemmen.Visible = False

@@ -277,4 +277,229 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
         Me.ModulAnzeige.Modul = Me.ModulAuswahl.GewaehltesModul
     End Sub
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Steuerelemente und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+    Friend WithEvents GestellBodenplatte As New Galnelio.Controls.ComboBox
+    Friend WithEvents lblImageTraegerart As New System.Windows.Forms.Label
+    Friend WithEvents RegisterkartenSteuerungBefestigungsmittel As New Galnelio.Controls.Panel With {.Name = "RegisterkartenSteuerungBefestigungsmittel"}
+    Friend WithEvents RegisterkartenSteuerungTraegerProfil As New Galnelio.Controls.Panel With {.Name = "RegisterkartenSteuerungTraegerProfil"}
+    Friend WithEvents tabSchiene As New RegisterkartenSchiene
+    Friend WithEvents UeberstandEinstellung As New UeberstandEinstellungControl
+    Friend WithEvents ModulAnzeige As New ModulAnzeigeControl
+    Friend WithEvents ModulAuswahl As New ModulAuswahlControl
+
+    ' Aus den Aufrufern: das aktuelle und das zuletzt gezeigte Gestellsystem (Name und Belegungen).
+    Private aktuellesGestellsystem As New GestellsystemAuswahl
+    Private letzterGestellsystemtyp As New GestellsystemAuswahl
+    Private aktuellerGestellsystemtyp As New GestellsystemAuswahl
+    Private m_SingleFixAnsicht As Boolean
+    Private m_Verschattungsliste As Object
+
+    Private Class GestellsystemAuswahl
+        Public Property NAME As String = ""
+        Public Property GestellBelegungen As New List(Of GestellBelegung)
+    End Class
+
+    ' Registerkarten der Schienenansicht, die eine Karte nach ihrem Namen wählen und zeigen.
+    Friend Class RegisterkartenSchiene
+        Inherits Galnelio.Controls.Navigation.RegisterkartenScrollable
+        Public Sub SelectTab(ByVal p_Name As String)
+            Me.SelectedID = p_Name
+        End Sub
+        Public Sub ShowTab(ByVal p_Name As String)
+            Me.Visible = True
+        End Sub
+    End Class
+
+    ' Einstellung des Überstands: Wertanzeige und Schieberegler.
+    Friend Class UeberstandEinstellungControl
+        Inherits System.Windows.Forms.UserControl
+        Public ReadOnly LabelWert As New System.Windows.Forms.Label
+        Public ReadOnly TrackBarWert As New System.Windows.Forms.TrackBar With {.Minimum = 0, .Maximum = 1000}
+        Public Sub New()
+            Me.Controls.Add(Me.LabelWert)
+            Me.Controls.Add(Me.TrackBarWert)
+        End Sub
+    End Class
+
+    ' Anzeige und Auswahl des Moduls.
+    Friend Class ModulAnzeigeControl
+        Inherits System.Windows.Forms.Label
+        Private m_Modul As Galnelio.Artikel.PVModul
+        Public Property Modul As Galnelio.Artikel.PVModul
+            Get
+                Return m_Modul
+            End Get
+            Set(ByVal value As Galnelio.Artikel.PVModul)
+                m_Modul = value
+                Me.Text = If(value Is Nothing, "", value.ToString())
+            End Set
+        End Property
+    End Class
+
+    Friend Class ModulAuswahlControl
+        Inherits System.Windows.Forms.ComboBox
+        Public ReadOnly Property GewaehltesModul As Galnelio.Artikel.PVModul
+            Get
+                Return TryCast(Me.SelectedItem, Galnelio.Artikel.PVModul)
+            End Get
+        End Property
+    End Class
+
+    ' Füllt die Gestellsystemtypen des Herstellers.
+    Private Sub GestellsystemtypenFuellen()
+        Me.ComboBoxGestellsystemtyp.Items.Clear()
+        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In New PVscout.Gestellsystem.Gestellsystemtyp() {
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_AUFSTAENDERUNG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID,
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ}
+            If typ IsNot Nothing Then Me.ComboBoxGestellsystemtyp.Items.Add(typ)
+        Next
+        If Me.ComboBoxGestellsystemtyp.Items.Count > 0 Then Me.ComboBoxGestellsystemtyp.SelectedIndex = 0
+    End Sub
+
+    ' Merkt sich, ob die SingleFix-Ansicht gilt; SingleFix hat keine Halteschraube.
+    Private Sub SingleFixAnsichtSetzen(ByVal p_SingleFix As Boolean)
+        m_SingleFixAnsicht = p_SingleFix
+        Me.CheckBoxHalteschraube.Enabled = Not p_SingleFix
+    End Sub
+
+    Private Sub EinlesenVerschattungsListe(ByVal p_Dachart As Object, ByVal p_Verschattungsliste As Object)
+        m_Verschattungsliste = p_Verschattungsliste
+    End Sub
+
+    ' Zweilagig wird auch der untere Haken gewählt.
+    Private Sub AufbaueLadestruktur(ByVal p_IstZweilagig As Boolean, ByVal p_Haken As Calnovia.Artikel.Haken, ByVal p_Ueberdachung As Boolean, ByVal p_Ueberstand As Decimal)
+        Me.ComboBoxHakenUnten.Enabled = p_IstZweilagig
+        Me.CheckBoxUeberstand.Checked = p_Ueberstand > 0
+    End Sub
+
+    ' Füllt die Klemmsysteme passend zum Rahmen des Moduls.
+    Private Sub ArtikellistenFuellen(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Haken As Calnovia.Artikel.Haken)
+        Me.ComboBoxKlemmsystem.Items.Clear()
+        Dim liste As Calnovia.Typ.Klemmsystem() = Calnovia.Typ.Klemmsystem.getKlemmsysteme()
+        If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then liste = Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmen()
+        If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then liste = Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
+        For Each k As Calnovia.Typ.Klemmsystem In liste
+            Me.ComboBoxKlemmsystem.Items.Add(k)
+        Next
+    End Sub
+
+    Private Function ArtikelSuchen(ByVal p_Artikelnummer As String) As Galnelio.Artikel.Artikel
+        Return ModPVscout.getArtikelAusDB(p_Artikelnummer)
+    End Function
+
+    Private Function getSchienenlaenge(ByVal p_Auswahl As SchienenlaengenAuswahl) As Decimal
+        If p_Auswahl Is Nothing OrElse p_Auswahl.Schiene Is Nothing Then Return 0
+        Return p_Auswahl.Schiene.Laenge_m
+    End Function
+
+    Private Function konvertiereLaenge(ByVal p_Laenge As Decimal) As Decimal
+        Return p_Laenge
+    End Function
+
+    Private Function getTraegerProfilArt() As Calnovia.Typ.TraegerProfilArt
+        Return TryCast(Me.cmbSchiene.SelectedItem, Calnovia.Typ.TraegerProfilArt)
+    End Function
+
+    Private Function Backup_getTraegerProfilArt() As Calnovia.Typ.TraegerProfilArt
+        If Me.TraegerProfilGtLv.SelectedItems.Count = 0 Then Return Nothing
+        Return TryCast(Me.TraegerProfilGtLv.SelectedItems(0).Tag, Calnovia.Typ.TraegerProfilArt)
+    End Function
+
+    Private Sub initLvColumns(ByVal p_lv As ListView)
+        p_lv.Columns.Add("", 200)
+    End Sub
+
+    Private Function hatBFMHaken(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm.istHaken()
+    End Function
+
+    Private Function hatBFMKlemmen(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm.istKlemme()
+    End Function
+
+    Private Function getTraegerProfilartenSingleFix() As Calnovia.Typ.TraegerProfilArt()
+        Return Calnovia.Typ.TraegerProfilArt.getTraegerProfilArtenSingleFixMontageKit()
+    End Function
+
+    Private Function getKlemmsystemeSingleFix() As Calnovia.Typ.Klemmsystem()
+        Return Calnovia.Typ.Klemmsystem.getKlemmsystemeSingleFixH()
+    End Function
+
+    Private Function getBezeichnung(ByVal p_Art As Calnovia.Typ.TraegerProfilArt) As String
+        Return Galnelio.Sprache.Sprache.getText(p_Art.TextKey)
+    End Function
+
+    Private Function getBeschreibung(ByVal p_Art As Calnovia.Typ.TraegerProfilArt) As String
+        Return p_Art.ToString()
+    End Function
+
+    ' Wählt die Schiene in der Auswahl, sonst die gesicherte.
+    Private Sub setLvListView(ByVal p_Auswahl As Calnovia.Typ.TraegerProfilArt, ByVal p_Sicherung As Calnovia.Typ.TraegerProfilArt)
+        If p_Auswahl IsNot Nothing AndAlso Me.cmbSchiene.Items.Contains(p_Auswahl) Then
+            Me.cmbSchiene.SelectedItem = p_Auswahl
+        ElseIf p_Sicherung IsNot Nothing AndAlso Me.cmbSchiene.Items.Contains(p_Sicherung) Then
+            Me.cmbSchiene.SelectedItem = p_Sicherung
+        End If
+    End Sub
+
+    ' Ohne gewählten Haken weist der Hinweis auf die fehlende Statik hin.
+    Private Sub PruefeAuslastung(ByVal p_Haken As Calnovia.Artikel.Haken)
+        Me.lblHinweisStatik.Visible = p_Haken Is Nothing
+    End Sub
+
+    Private Sub InitHAuslastungSchiene()
+        Me.lvAuslastungSchiene.Items.Clear()
+    End Sub
+
+    Private Sub InitKomponenteTraegerProfil()
+        Me.initSchienen(Me.lvTraegerprofile, TryCast(Me.ComboBoxHaken.SelectedItem, Calnovia.Artikel.Haken))
+    End Sub
+
+    Private Sub uebernehmeModulUndBfm(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Bfm As Calnovia.Artikel.Haken)
+        Me.ModulAnzeige.Modul = p_PVModul
+        If p_Bfm IsNot Nothing AndAlso Me.ComboBoxHaken.Items.Contains(p_Bfm) Then Me.ComboBoxHaken.SelectedItem = p_Bfm
+    End Sub
+
+    ' Die Systemfragen nach dem gewählten Befestigungsmittel.
+    Private Function SystemIstCalnoviaSingleFix(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.istSingleFix()
+    End Function
+
+    Private Function SystemIstCalnoviaSingleFixVertikal(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.istSingleFixVMontageKit()
+    End Function
+
+    Private Function SystemIstCalnoviaDoppelKopf(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.istSingleFixH()
+    End Function
+
+    Private Function SystemBrauchtKeinTraegerprofil(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.istSingleFix() AndAlso Not p_Bfm.istSingleFixMitSchiene()
+    End Function
+
+    Private Function SystemBrauchtSoloProfil(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.istSingleFixMitSchiene()
+    End Function
+
+    Private Function SystemHatZusatzoption(ByVal p_Bfm As Calnovia.Artikel.Haken) As Boolean
+        Return p_Bfm IsNot Nothing AndAlso p_Bfm.IstVerstaerkbar
+    End Function
+
+    Private Sub setTraegerprofilAnsichtAktiv(ByVal p_Aktiv As Boolean)
+        Me.panTraegerprofil.Visible = p_Aktiv
+    End Sub
+
+    Private Sub setBefestigungsmittelAnsichtAktiv(ByVal p_Aktiv As Boolean)
+        Me.lvBFM.Visible = p_Aktiv
+    End Sub
+
+    ' Zeigt wieder beide Ansichten.
+    Private Sub defaultDiaAllesDurchgehen()
+        Me.setBefestigungsmittelAnsichtAktiv(True)
+        Me.setTraegerprofilAnsichtAktiv(True)
+    End Sub
+#End Region
+
 End Class

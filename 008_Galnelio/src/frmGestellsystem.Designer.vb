@@ -35,6 +35,7 @@ Partial Class FrmGestellsystem
         Me.numPV1LageDaecher = New Galnelio.Controls.NumericUpDown()
         Me.uneReihenabstand = New Galnelio.Controls.NumericUpDown()
         Me.tb_Anstellwinkel = New System.Windows.Forms.TextBox()
+        Me.Zusatzlast = New FrmGestellsystem.ZusatzlastEingabe()
         Me.pGestellsystemHersteller.SuspendLayout()
         CType(Me.numSonnenEinfallwinkel_grad, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -164,6 +165,12 @@ Partial Class FrmGestellsystem
         Me.tb_Anstellwinkel.Visible = False
         Me.tb_Anstellwinkel.Enabled = False
         Me.pGestellsystemHersteller.Controls.Add(Me.tb_Anstellwinkel)
+        Me.Zusatzlast.Location = New System.Drawing.Point(306, 60)
+        Me.Zusatzlast.Name = "Zusatzlast"
+        Me.Zusatzlast.Size = New System.Drawing.Size(41, 21)
+        Me.Zusatzlast.Visible = False
+        Me.Zusatzlast.Enabled = False
+        Me.pGestellsystemHersteller.Controls.Add(Me.Zusatzlast)
         '
         'FrmGestellsystem
         '
@@ -192,4 +199,5 @@ Partial Class FrmGestellsystem
     Friend WithEvents numPV1LageDaecher As Galnelio.Controls.NumericUpDown
     Friend WithEvents uneReihenabstand As Galnelio.Controls.NumericUpDown
     Friend WithEvents tb_Anstellwinkel As System.Windows.Forms.TextBox
+    Friend WithEvents Zusatzlast As FrmGestellsystem.ZusatzlastEingabe
 End Class

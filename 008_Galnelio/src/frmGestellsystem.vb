@@ -491,4 +491,19 @@ Public Class FrmGestellsystem
         Me.Label1.Show()
 
     End Sub
+    ' Aus den Aufrufern: Eingabe einer Zusatzlast (gesetzt, wenn freigegeben und ungleich 0).
+    Friend Class ZusatzlastEingabe
+        Inherits Galnelio.Controls.NumericUpDown
+        Public ReadOnly Property IstGesetzt As Boolean
+            Get
+                Return Me.Enabled AndAlso Me.Value <> 0
+            End Get
+        End Property
+        Public ReadOnly Property Wert As Decimal
+            Get
+                Return Me.Value
+            End Get
+        End Property
+    End Class
+
 End Class

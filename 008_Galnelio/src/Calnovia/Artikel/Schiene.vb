@@ -440,6 +440,13 @@ Namespace Calnovia.Artikel
             End Get
         End Property
 
+        ' Aus den Aufrufern: die Länge der Schiene in m.
+        Public ReadOnly Property Laenge As Decimal
+            Get
+                Return Me.Laenge_m
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -445,6 +445,9 @@ Namespace Calnovia.Typ
 
 #End Region
 
+        ' Aus den Aufrufern (Anzeige der Modulklemmen): das Spannmittel der Klemmen, gehalten wie gesetzt.
+        Public Property Spannmittel As String = ""
+
     End Class
 
 End Namespace

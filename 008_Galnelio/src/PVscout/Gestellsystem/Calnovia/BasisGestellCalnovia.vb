@@ -696,5 +696,12 @@ Namespace PVscout.Gestellsystem.Calnovia
 #End Region
 
 
+        ' Aus den Aufrufern: zweilagig ist das zweilagige Klemmsystem.
+        Public ReadOnly Property IstZweilagig As Boolean
+            Get
+                Return TypeOf Me Is ZweilaigigesKlemmsystem
+            End Get
+        End Property
+
     End Class
 End Namespace
