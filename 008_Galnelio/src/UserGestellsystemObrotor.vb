@@ -171,4 +171,107 @@ Partial Public Class UserGestellsystemObrotor
 
 #End Region
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Steuerelemente und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+    Friend WithEvents napDachausstiegHoehe As New WertEingabe
+    Friend WithEvents napRandabstand As New WertEingabe
+    Friend WithEvents napEckabstand As New WertEingabe
+    Friend WithEvents napReihenanzahl As New WertEingabe
+
+    ' Zahleneingabe mit dem Wert als Double.
+    Friend Class WertEingabe
+        Inherits Galnelio.Controls.NumericUpDown
+        Public Sub New()
+            Me.Maximum = 100000
+            Me.DecimalPlaces = 2
+        End Sub
+        Public Property Wert As Double
+            Get
+                Return CDbl(Me.Value)
+            End Get
+            Set(ByVal value As Double)
+                Me.Value = Math.Max(Me.Minimum, Math.Min(Me.Maximum, CDec(value)))
+            End Set
+        End Property
+    End Class
+
+    ' Der im Bildschirm gewählte Gestellsystemtyp.
+    Private Class GestellsystemAuswahl
+        Public Property Gestellsystemtyp As PVscout.Gestellsystem.Gestellsystemtyp
+    End Class
+
+    Private ReadOnly Property pGestellsystem As GestellsystemAuswahl
+        Get
+            Return New GestellsystemAuswahl With {.Gestellsystemtyp = TryCast(Me.cbxGestellsystem.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp)}
+        End Get
+    End Property
+
+    ' Die zuletzt gezeigte Registerkarte (ihr Schlüssel).
+    Private Class RegisterkartenAuswahl
+        Public Property Schluessel As String = ""
+    End Class
+
+    Private pRegisterkarte As New RegisterkartenAuswahl
+
+    ' Zeigt die Seite p_Seite (1 bis 5) des Bildschirms.
+    Private Sub setAnsicht(ByVal p_Seite As Integer)
+        Me.pnlSeite1.Visible = (p_Seite = 1)
+        Me.pnlSeite2.Visible = (p_Seite = 2)
+        Me.pnlSeite3.Visible = (p_Seite = 3)
+        Me.pnlSeite4.Visible = (p_Seite = 4)
+        Me.pnlSeite5.Visible = (p_Seite = 5)
+    End Sub
+
+    Private Sub initOberflaeche()
+        Me.SichtbarkeitSetzen()
+    End Sub
+
+    Private Sub DachdatenAnzeigen(ByVal p_Dachbreite As Object, ByVal p_Dachlaenge As Object, ByVal p_Dachneigung As Object)
+        Me.LabelDachart.Text = String.Format("{0} x {1} m, {2}°", p_Dachbreite, p_Dachlaenge, p_Dachneigung)
+    End Sub
+
+    ' Füllt die Liste der Obrotor-Systeme (falls leer) und setzt die höchste Reihenanzahl.
+    Private Sub ListenBefuellen(ByVal p_MaxReihen As Integer)
+        If Me.cbxGestellsystem.Items.Count = 0 AndAlso Me.cbxGestellsystem.DataSource Is Nothing Then
+            Me.cbxGestellsystem.Items.AddRange(New Object() {PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG,
+                PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST,
+                PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF, PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF})
+        End If
+        Me.napReihenanzahl.Maximum = p_MaxReihen
+    End Sub
+
+    ' Stellt die Steuerelemente auf den gewählten Typ ein.
+    Private Sub AuswahlAktualisieren()
+        Me.init_pGestellsystem()
+    End Sub
+
+    ' Auf diesem Bildschirm hängt nichts weiter vom Modul ab.
+    Private Sub ModulauswahlAktualisieren()
+    End Sub
+
+    ' Das Trapezprofil wird nur auf Trapezblech gewählt.
+    Private Sub EindeckungAktualisieren()
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Me.cbxTrapezprofil.Enabled = dach IsNot Nothing AndAlso dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+    End Sub
+
+    Private Sub SichtbarkeitSetzen()
+        Me.pnlOptionen.Enabled = Me.chkOptionen.Checked
+    End Sub
+
+    Private Sub ExpertenfelderAnzeigen()
+        Me.pnlOptionen.Visible = True
+    End Sub
+
+    ' Die Ballastberechnung ist aktiv, wenn sie im Bildschirm eingeschaltet ist.
+    Private Function istBallastberechnungAktiv() As Boolean
+        Return Object.Equals(Me.comboBallastgewichtEinschalten.SelectedItem, Galnelio.Typ.Entscheidung.JA)
+    End Function
+
+    ' Die Ständerhöhe wird nur mit eigenen Werten eingegeben.
+    Private Sub updateStaenderhoeheBenoetigt()
+        Me.tStuetzenhoehe.Enabled = Object.Equals(Me.cbxEigeneWerte.SelectedValue, Galnelio.Typ.Entscheidung.JA)
+    End Sub
+#End Region
+
 End Class

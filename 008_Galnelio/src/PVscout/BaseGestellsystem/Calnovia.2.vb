@@ -405,9 +405,9 @@ Namespace PVscout.BaseGestellsystem
             Return Me.Dachkonstruktion
         End Function
 
-        ' Aus den Aufrufern: die Auslastungsansicht steht für Flachdächer bereit.
+        ' Aus den Aufrufern: die Auslastungsansicht steht bereit, wenn die Calnovia-Auslastung freigeschaltet ist.
         Private Function istAuslastungVerfuegbar() As Boolean
-            Return True
+            Return ModStyleVerwaltung.CalnoviaAuslastungAktiv()
         End Function
 
         ' Aus den Aufrufern: Solo-Profile an der gesetzten TraegerProfilArt erkannt.
