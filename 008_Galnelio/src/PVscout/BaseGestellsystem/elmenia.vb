@@ -503,5 +503,21 @@ Public Class elmenia
 #End Region
 
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Aus den Aufrufern (Bildschirm elmenia): das Schienensystem ist der Modulträger.
+    Public ReadOnly Property Schienensystem As Global.elmenia.Typ.Schienentyp
+        Get
+            Return Me.Modultraeger
+        End Get
+    End Property
+
+    ' Aus den Aufrufern: alle Gestellbelegungen, die das System anbietet.
+    Public ReadOnly Property AlleBelegungen As Galnelio.Typ.GestellBelegung()
+        Get
+            Return Galnelio.Typ.GestellBelegung.getGestellBelegung(0)
+        End Get
+    End Property
+#End Region
+
 End Class
 End Namespace

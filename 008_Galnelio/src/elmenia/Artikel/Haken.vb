@@ -357,5 +357,9 @@ Public Class Haken
 
 #End Region
 
+    ' Aus den Aufrufern (Bildschirm elmenia): Eigenschaften des Hakens, gehalten wie gesetzt.
+    Public Property MitSchraube As Boolean
+    Public Property istJustierbar As Boolean
+
 End Class
 End Namespace

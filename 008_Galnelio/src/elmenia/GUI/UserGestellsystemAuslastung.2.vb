@@ -140,7 +140,7 @@ Partial Public Class UserGestellsystemAuslastung
         Else
             If Me.cbSchraube.SelectedIndex = -1 Then
                 If Me.cbSchraube.Items.Count > 0 Then
-                    mySchraube = CType(ArtikelStamm.HoleArtikel("STANDARDSCHRAUBE"), Artikel.Schraube)
+                    mySchraube = CType(ModPVscout.getArtikelAusDB("STANDARDSCHRAUBE"), Artikel.Schraube)
                     If mySchraube IsNot Nothing Then
                         Me.cbSchraube.SelectedItem = mySchraube
                     End If
@@ -157,7 +157,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' This repeats the fallback for a stored screw that was not found in the list.
         If Me.cbSchraube.SelectedIndex = -1 Then
             If Me.cbSchraube.Items.Count > 0 Then
-                myStandardSchraube = CType(ArtikelStamm.HoleArtikel("STANDARDSCHRAUBE"), Artikel.Schraube)
+                myStandardSchraube = CType(ModPVscout.getArtikelAusDB("STANDARDSCHRAUBE"), Artikel.Schraube)
                 If myStandardSchraube IsNot Nothing Then
                     Me.cbSchraube.SelectedItem = myStandardSchraube
                 End If
@@ -213,5 +213,103 @@ Partial Public Class UserGestellsystemAuslastung
         ' Drawing comes last so the picture reflects the hooks and rails written above.
         zeichneBildAuf()
     End Sub
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Steuerelemente, Werte und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+    Friend WithEvents plBildBFM As New Galnelio.Controls.PictureBox
+    Friend WithEvents plBildBFMDetail As New Galnelio.Controls.PictureBox
+    Friend WithEvents ModulAnzeige As New System.Windows.Forms.Label
+    Friend WithEvents CTRL_BelegungsplanMitSparrenAnzeige As New Galnelio.Controls.Panel With {.Text = "Belegungsplan"}
+    Friend WithEvents CTRL_Auslastung As New Galnelio.Controls.Panel With {.Text = "Auslastung"}
+
+    Private Property WerteGeaendert As Boolean
+    ' Die Gestellbelegungen, die der Bildschirm anbietet.
+    Private komponenteGestellbelegung As New List(Of Galnelio.Typ.GestellBelegung)
+    ' Aus den Aufrufern: das elmenia-System, dessen Belegungen der Bildschirm anbietet.
+    Private mMarGestell As New PVscout.BaseGestellsystem.elmenia()
+
+    ' Füllt die Dacheindeckungen in die Auswahl und wählt die des Dachs.
+    Private Sub fuelleDacheindeckungen(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Object)
+        Me.cbUntergestell.Items.Clear()
+        If p_Dacheindeckung IsNot Nothing Then
+            Me.cbUntergestell.Items.Add(p_Dacheindeckung)
+            Me.cbUntergestell.SelectedIndex = 0
+        End If
+    End Sub
+
+    ' Füllt die Schienentypen des Herstellers in die Auswahl und wählt den gegebenen.
+    Private Sub fuelleSchienenAuswahl(ByVal p_Combo As System.Windows.Forms.ComboBox, ByVal p_Schienentyp As Global.elmenia.Typ.Schienentyp)
+        p_Combo.Items.Clear()
+        For Each typ As Global.elmenia.Typ.Schienentyp In ModDatenbankElmenia.getDatabase_elmeniaSchienentyp()
+            p_Combo.Items.Add(typ)
+        Next
+        If p_Schienentyp IsNot Nothing AndAlso p_Combo.Items.Contains(p_Schienentyp) Then p_Combo.SelectedItem = p_Schienentyp
+    End Sub
+
+    ' Schreibt Modul- und Grundträger (das Schienensystem ist der Modulträger).
+    Private Sub schreibeWerteSchienen(ByVal p_Schienensystem As Global.elmenia.Typ.Schienentyp, ByVal p_Modultraeger As Global.elmenia.Typ.Schienentyp, ByVal p_Grundtraeger As Global.elmenia.Typ.Schienentyp)
+        Me.schreibeWerteSchienen(p_Modultraeger, p_Grundtraeger)
+    End Sub
+
+    Private Sub setzeModul(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Schienentyp As Global.elmenia.Typ.Schienentyp)
+        Me.ModulAnzeige.Text = If(p_PVModul Is Nothing, "", p_PVModul.ToString())
+    End Sub
+
+    Private Sub aktualisiereGestellBelegung()
+        Me.cbGestellBelegung.Items.Clear()
+        For Each belegung As Galnelio.Typ.GestellBelegung In Me.komponenteGestellbelegung
+            Me.cbGestellBelegung.Items.Add(belegung)
+        Next
+    End Sub
+
+    Private Sub schreibeDachHaken(ByVal p_Haken As Global.elmenia.Artikel.Haken)
+        If p_Haken IsNot Nothing AndAlso Me.cbHaken.Items.Contains(p_Haken) Then Me.cbHaken.SelectedItem = p_Haken
+    End Sub
+
+    Private Sub schreibeZweitenHaken(ByVal p_Haken As Global.elmenia.Artikel.Haken)
+        If p_Haken IsNot Nothing AndAlso Me.cboHaken.Items.Contains(p_Haken) Then Me.cboHaken.SelectedItem = p_Haken
+    End Sub
+
+    Private Sub addeSchienenTyp(ByVal p_Schienentyp As Global.elmenia.Typ.Schienentyp, ByVal p_SchienentypGt As Global.elmenia.Typ.Schienentyp)
+        Me.schreibeWerteSchienen(p_Schienentyp, p_SchienentypGt)
+    End Sub
+
+    Private Sub schreibeSchienen()
+        Me.lvsDerSchienenSteuern()
+    End Sub
+
+    Private Sub zeichneBildAuf()
+        Me.Invalidate(True)
+    End Sub
+
+    Private Sub lvAuswertungSchienenLaenge()
+        Me.lvsDerSchienenSteuern()
+    End Sub
+
+    Private Sub auslegungAktualisierenMt()
+        Me.lvsDerSchienenSteuern()
+    End Sub
+
+    Private Sub auslegungAktualisierenGt()
+        Me.lvsDerSchienenSteuern()
+    End Sub
+
+    Private Sub lvsDerSchienen(ByVal p_lv As System.Windows.Forms.ListView)
+        p_lv.Refresh()
+    End Sub
+
+    Private Sub ModulUndHakenAnzeigen(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Haken As Global.elmenia.Artikel.Haken)
+        Me.setzeModul(p_PVModul, Nothing)
+        Me.schreibeDachHaken(p_Haken)
+    End Sub
+
+    Private Sub BelegungsplanSteuern(ByVal p_Sichtbar As Boolean)
+        Me.CTRL_BelegungsplanMitSparrenAnzeige.Visible = p_Sichtbar
+    End Sub
+
+    Private Sub AnzeigeAktualisieren()
+        Me.Refresh()
+    End Sub
+#End Region
+
 End Class
 End Namespace
