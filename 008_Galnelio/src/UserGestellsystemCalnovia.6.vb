@@ -21,6 +21,19 @@ Partial Public Class UserGestellsystemCalnovia
             m_Schiene = p_Schiene
         End Sub
 
+        ' Aus den Aufrufern: die Länge der Schiene in m (auch als Auswahlwert).
+        Public ReadOnly Property Laenge As Decimal
+            Get
+                Return DirectCast(m_Schiene, Schiene).Laenge_m
+            End Get
+        End Property
+
+        Public ReadOnly Property Wert As Decimal
+            Get
+                Return Me.Laenge
+            End Get
+        End Property
+
         ''' <summary>
         ''' A length of 2.5 shows as "2.5 m", with the current culture's decimal separator.
         ''' </summary>

@@ -387,4 +387,45 @@ Partial Class UserGestellsystemCalnovia
 
     End Sub
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+
+    ' Füllt die Gestellsystemtypen des Herstellers.
+    Private Sub GestellsystemtypenLaden()
+        Me.cBox_Gestellsystem.Items.Clear()
+        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In New PVscout.Gestellsystem.Gestellsystemtyp() {
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_AUFSTAENDERUNG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID,
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX,
+                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ}
+            If typ IsNot Nothing Then Me.cBox_Gestellsystem.Items.Add(typ)
+        Next
+        If Me.cBox_Gestellsystem.Items.Count > 0 Then Me.cBox_Gestellsystem.SelectedIndex = 0
+    End Sub
+
+    ' Mit SingleFix gilt das Rastermaß.
+    Private Sub Rastermass_cBox_setSelectedIndex(ByVal p_MitRastermass As Boolean)
+        Me.chk_Rastermass.Checked = p_MitRastermass
+    End Sub
+
+    ' Übernimmt das Modul in die Anzeige der Klemmenhöhen.
+    Private Sub ModulAufGUISchreiben(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Neu As Boolean)
+        If p_PVModul Is Nothing Then Return
+        Me.txtEndklemmenHoehe.Text = p_PVModul.Dicke_mm.ToString()
+        Me.txtMittelklemmenHoehe.Text = p_PVModul.Dicke_mm.ToString()
+    End Sub
+
+    ' Der Dachhersteller des Kunden wird in der Herstellerauswahl gewählt, wenn er dort steht.
+    Private Sub Kundendachhersteller_GestellVerwaltung(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dachhersteller As Object)
+        If p_Dachhersteller IsNot Nothing AndAlso Me.cBox_GestellHersteller.Items.Contains(p_Dachhersteller) Then
+            Me.cBox_GestellHersteller.SelectedItem = p_Dachhersteller
+        End If
+    End Sub
+
+    ' Das Rapportmaß gilt nur mit Rastermaß.
+    Private Sub UpdateRechteckigesRapportmaß(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.cBox_Gestell_SchienenlaengenAuswahl.Enabled = Not Me.chk_Rastermass.Checked
+    End Sub
+#End Region
+
 End Class

@@ -115,5 +115,9 @@ Namespace Calnovia.Artikel
 
 #Region "Eigenschaften"
 #End Region
+        ' Aus den Aufrufern: der Anstellwinkelbereich der Stütze; 0, bis die Artikeldaten ihn setzen.
+        Public Property AnstellWinkel_min As Decimal
+        Public Property AnstellWinkel_max As Decimal
+
     End Class
 End Namespace

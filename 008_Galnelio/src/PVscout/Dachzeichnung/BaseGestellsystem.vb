@@ -441,5 +441,8 @@ LBL_EXIT:
             End Get
         End Property
 
+        ' Aus den Aufrufern (Bildschirme): die Montagezeit des Systems, gehalten wie gesetzt.
+        Public Property MontageZeit As Decimal
+
     End Class
 End Namespace
