@@ -444,5 +444,13 @@ LBL_EXIT:
         ' Aus den Aufrufern (Bildschirme): die Montagezeit des Systems, gehalten wie gesetzt.
         Public Property MontageZeit As Decimal
 
+        ' Aus den Aufrufern: die Höhe der Aufständerung ist die Gesamthöhe des Systems in mm (0 ohne System).
+        Public ReadOnly Property AufstaenderungHoehe As Double
+            Get
+                If Me.IGestellsystem Is Nothing Then Return 0
+                Return Me.IGestellsystem.GesamtHoehe_mm
+            End Get
+        End Property
+
     End Class
 End Namespace

@@ -895,6 +895,13 @@ Namespace PVscout.Dachzeichnung
         Public Property Integer2 As Integer
 #End Region
 
+        ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).
+        Public ReadOnly Property Gebaeude As DatenDachzeichnung
+            Get
+                Return Me
+            End Get
+        End Property
+
     End Class
 
 End Namespace

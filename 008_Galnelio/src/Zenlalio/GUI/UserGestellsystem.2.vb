@@ -299,5 +299,63 @@ Partial Public Class UserGestellsystem
 
 #End Region
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+
+    ' Zeigt die Dachart des Dachs.
+    Private Sub DachdatenAnzeigen(ByVal p_Dach As Object, ByVal p_Gebaeude As Object, ByVal p_Standort As Object)
+        Me.LabelDachart.Text = If(p_Dach Is Nothing, "", p_Dach.ToString())
+    End Sub
+
+    ' Zeigt den Fortschritt des Ladens (unter 100 % mit Wartecursor).
+    Private Sub FortschrittAnzeigen(ByVal p_Prozent As Integer)
+        Me.Cursor = If(p_Prozent < 100, System.Windows.Forms.Cursors.WaitCursor, System.Windows.Forms.Cursors.Default)
+    End Sub
+
+    ' Zeigt den Standort, nach dem sich die Lasten richten.
+    Private Sub LastenAnzeigen(ByVal p_Gebaeude As Object, ByVal p_Standort As Object, ByVal p_Lasten As Object)
+        Me.lblAnmerkungText.Text = If(p_Standort Is Nothing, "", p_Standort.ToString())
+    End Sub
+
+    ' Füllt die Endklemmen, die zur Schiene passen.
+    Private Sub EndklemmenFuellen(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Schienentyp As Global.Zenlalio.Typ.Schienentyp)
+        Me.ComboBoxEndklemme.Items.Clear()
+        Dim liste As Global.Zenlalio.Typ.Klemmsystem() = If(p_Schienentyp Is Nothing, Global.Zenlalio.Typ.Klemmsystem.getKlemmsysteme(), Global.Zenlalio.Typ.Klemmsystem.getKlemmsysteme(p_Schienentyp))
+        For Each k As Global.Zenlalio.Typ.Klemmsystem In liste
+            Me.ComboBoxEndklemme.Items.Add(k)
+        Next
+    End Sub
+
+    ' Wählt die Schiene in der Auswahl.
+    Private Sub SchieneUebernehmen(ByVal p_Schienentyp As Global.Zenlalio.Typ.Schienentyp)
+        If p_Schienentyp IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Contains(p_Schienentyp) Then Me.ComboBoxSchiene.SelectedItem = p_Schienentyp
+    End Sub
+
+    ' Die Aufständerungswinkel stehen in der Auswahl des Designers.
+    Private Sub AufstaenderungFuellen()
+    End Sub
+
+    ' Ein neuer Systemtyp ändert das Auslegungsergebnis: die Anzeige wird neu gezeichnet.
+    Private Sub SetInputInAuslegungout()
+        Me.Refresh()
+    End Sub
+
+    ' Anordnung ohne und mit Rückwand (Textschlüssel tragen ihren Namen).
+    Private Sub AnordnungFuellen()
+        Me.ComboBoxAnordnung.Items.Clear()
+        Me.ComboBoxAnordnung.Items.Add(Galnelio.Sprache.Sprache.getText("OHNE_RUECKWAND"))
+        Me.ComboBoxAnordnung.Items.Add(Galnelio.Sprache.Sprache.getText("MIT_RUECKWAND"))
+        Me.ComboBoxAnordnung.SelectedIndex = 0
+    End Sub
+
+    ' Füllt die Verfeinerungen der Geländekategorie.
+    Private Sub GelaendekategorienFuellen()
+        Me.ComboBoxGelaendekategorie.Items.Clear()
+        For Each gk As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung In Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getGelaendekategorienMischprofile()
+            Me.ComboBoxGelaendekategorie.Items.Add(gk)
+        Next
+    End Sub
+#End Region
+
 End Class
 End Namespace
