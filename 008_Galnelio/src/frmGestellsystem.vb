@@ -98,14 +98,14 @@ Public Class FrmGestellsystem
     ''' <remarks></remarks>
     Private Sub buFrmBaseOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buFrmBaseOk.Click
 
-        If Me.Gestellsystem.GestellsystemHersteller = Standort.Region.GESTELLSYSTEM_VELTEREX Then
+        If Me.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Velterex Then
             If Not checkForVelterex() Then
                 Return
             End If
             Me.Close()
         End If
 
-        If Me.Gestellsystem.GestellsystemHersteller = Standort.Region.GESTELLSYSTEM_WELVOTIA_GARLEREN Then
+        If Me.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Welvotia Then
             ' A False result keeps the dialog open with the invalid fields coloured.
             If Not checkForWelvotia() Then
                 Return
@@ -119,7 +119,7 @@ Public Class FrmGestellsystem
         If Me.userGestellsystemTyp IsNot Nothing AndAlso Me.Gestellsystem IsNot Nothing Then
             ' Ballast and cable accessory options are stored only for Obrotor with a Obrotor
             ' panel. Every other manufacturer closes right after the event.
-            If Me.Gestellsystem.GestellsystemHersteller = Standort.Region.GESTELLSYSTEM_OBROTOR AndAlso
+            If Me.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Obrotor AndAlso
                TypeOf Me.userGestellsystemTyp Is UserGestellsystemObrotor AndAlso
                CType(Me.userGestellsystemTyp, UserGestellsystemObrotor) IsNot Nothing Then
                 Try
@@ -160,7 +160,7 @@ Public Class FrmGestellsystem
     ''' <remarks></remarks>
     Private Function checkForWelvotia() As Boolean
         Dim result As Boolean
-        If Me.Gestellsystem.GestellsystemHersteller <> Standort.Region.GESTELLSYSTEM_WELVOTIA_GARLEREN Then
+        If Me.Gestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Welvotia Then
             Return True
         End If
 
@@ -212,7 +212,7 @@ Public Class FrmGestellsystem
     ''' <remarks></remarks>
     Private Function checkForVelterex() As Boolean
         Dim result As Boolean
-        If Me.Gestellsystem.GestellsystemHersteller = Standort.Region.GESTELLSYSTEM_VELTEREX Then
+        If Me.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Velterex Then
             ' Flat roofs skip the topology check and always pass.
             If Me.Dachart <> Galnelio.Typ.Dachart.FLACHDACH Then
                 result = False

@@ -242,7 +242,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
             ' Nothing.
             If Not IstGarlerenKombinationGueltig(TryCast(objDach.Gestellsystem, Global.PVscout.Gestellsystem.Welvotia.Garleren), CType(objDach.Dachart, Galnelio.Typ.Dachart), CType(objDach.Dacheindeckung, Galnelio.Typ.Dacheindeckung), CType(objDach.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion), nudSchindelverschnitt.Value) Then
 
-                ModMsgBox.MsgBox(Sprache.TranslateUI(""), MsgBoxStyle.Information, "", 0UI, 0US, 0)
+                ModMsgBox.MsgBox(Sprache.Sprache.getText(""), MsgBoxStyle.Information, "", 0UI, 0US, 0)
 
             End If
 
@@ -258,5 +258,18 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
         nudLattenabstand.Enabled = p_status
 
     End Sub
+
+#Region "Von den Aufrufern abgeleitet"
+    ' Aus den Aufrufern: die vom Bildschirm übernommenen Werte, gehalten wie gesetzt.
+    Private Property Schindelverschnitt As Decimal
+    Private Property Ueberdeckung As Decimal
+
+    ' Aus den Aufrufern: die Kombination gilt, wenn ein GarleRen-System zum Dach gehört.
+    Private Function IstGarlerenKombinationGueltig(ByVal p_Garleren As Global.PVscout.Gestellsystem.Welvotia.Garleren, ByVal p_Dachart As Galnelio.Typ.Dachart,
+                                                   ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion,
+                                                   ByVal p_Schindelverschnitt As Decimal) As Boolean
+        Return p_Garleren IsNot Nothing
+    End Function
+#End Region
 
 End Class
