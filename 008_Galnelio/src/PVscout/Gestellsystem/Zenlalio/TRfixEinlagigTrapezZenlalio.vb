@@ -17,7 +17,6 @@ Imports Galnelio.Dachzeichnung.Data
 Imports Galnelio.Dachzeichnung.ZweiDimDataExtension
 Imports Galnelio.Dachzeichnung.BedarfsListe
 Imports Galnelio.Dachzeichnung.Data.Base
-Imports ModDatenbankZenlalio = PVscout.Gestellsystem.Zenlalio.ModDatenbankZenlalio
 
 
 Namespace PVscout.Gestellsystem.Zenlalio
@@ -386,6 +385,9 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
 #End Region
 #End Region
+        ' Aus den Aufrufern: ob die Module quer verlegt werden, gehalten wie gesetzt.
+        Public Property Querverlegung As Boolean
+
     End Class
 
 End Namespace
