@@ -323,8 +323,8 @@ Partial Class UserGestellsystemCalnovia
             ' throws, "n.v." is shown instead of a number.
             If (CalnoviaGestell.Dachneigung < 1) Or (CalnoviaGestell.Dachneigung > 90) Then
                 Try
-                    If Galnelio.Raum.AktiverRaum IsNot Nothing AndAlso Galnelio.Raum.AktiverRaum.AktivesDach IsNot Nothing AndAlso Galnelio.Raum.AktiverRaum.AktivesDach.Dachneigung > 1 Then
-                        Me.Gestellsystem.klb_DachNeigung.Value = CDec(Galnelio.Raum.AktiverRaum.AktivesDach.Dachneigung)
+                    If ModPVscout.getAktuellesDach() IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Dachneigung > 1 Then
+                        Me.Gestellsystem.klb_DachNeigung.Value = CDec(ModPVscout.getAktuellesDach().Dachneigung)
                     Else
                         Me.Gestellsystem.klb_DachNeigung.Value = CDec(Galnelio.Rapportmass.STANDARDNEIGUNG)
                     End If

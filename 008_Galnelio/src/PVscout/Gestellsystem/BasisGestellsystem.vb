@@ -389,5 +389,17 @@ Namespace PVscout.Gestellsystem
         Public Function addModul(ByVal p_richtung As Galnelio.Typ.Richtung, ByVal p_anZahlAnzubauenderModule As Integer, ByVal roofElemente As Object) As Boolean Implements IGestellsystem.addModul
             Return False
         End Function
+        ' Aus den Aufrufern (DatenDachzeichnung): ein Versatzbrett trägt sein eigenes Modul; ohne Versatzbrett
+        ' stellt Systemparameter das System auf das Modul des Dachs ein.
+        Public Class VersatzbrettDaten
+            Public Property PVModul As Galnelio.Artikel.PVModul
+        End Class
+
+        Public Property Versatzbrett As VersatzbrettDaten
+
+        Public Sub Systemparameter(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
     End Class
 End Namespace

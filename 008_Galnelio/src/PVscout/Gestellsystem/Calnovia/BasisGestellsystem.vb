@@ -506,6 +506,18 @@ Public MustInherit Class BasisGestellsystem
         Return False
     End Function
 
+        ' Aus den Aufrufern (DatenDachzeichnung): ein Versatzbrett trägt sein eigenes Modul; ohne Versatzbrett
+        ' stellt Systemparameter das System auf das Modul des Dachs ein.
+        Public Class VersatzbrettDaten
+            Public Property PVModul As Galnelio.Artikel.PVModul
+        End Class
+
+        Public Property Versatzbrett As VersatzbrettDaten
+
+        Public Sub Systemparameter(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+            Me.Modul = p_PVModul
+        End Sub
+
 End Class
 
 End Namespace

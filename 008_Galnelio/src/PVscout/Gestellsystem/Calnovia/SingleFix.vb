@@ -835,6 +835,28 @@ Namespace PVscout.Gestellsystem.Calnovia
 
         End Function
 
+        ' Aus den Aufrufern: die Fehlertexte des Systems (Textschlüssel tragen ihren Namen).
+        Private NotInheritable Class SprachLibrary
+            Public Shared Function GetSprache() As SprachTexte
+                Return New SprachTexte()
+            End Function
+        End Class
+
+        Private NotInheritable Class SprachText
+            Public Property Text As String
+        End Class
+
+        Private NotInheritable Class SprachTexte
+            Public ReadOnly Property Fehler_SingleFixArtNichtUnterstuetzt As SprachText
+                Get
+                    Return New SprachText With {.Text = Galnelio.Sprache.Sprache.getText("Fehler_SingleFixArtNichtUnterstuetzt")}
+                End Get
+            End Property
+            Public Function Fehler_TypeNichtGefunden(ByVal p_Typ As String) As String
+                Return Galnelio.Sprache.Sprache.getText("Fehler_TypeNichtGefunden") & " " & p_Typ
+            End Function
+        End Class
+
     End Class
 
 End Namespace
