@@ -409,5 +409,32 @@ Partial Public Class Obrotor
     Public Property IsE_Modul_Montage As Boolean
 #End Region
 
+#Region "Von den Aufrufern abgeleitet (Serialisierung, Reihenteilung)"
+    ' Aus den Aufrufern (WriteXml): der Auftraggeber der Berechnung und die Ballastwerte, gehalten wie gesetzt.
+    Public Property TaskOwner As System.Xml.Serialization.IXmlSerializable
+    Public Property BallastAbhebenEinzel As Boolean
+    Public Property AnzahlReihen As Integer
+    Public Property Art_Kennung As String = ""
+
+    ' Aus den Aufrufern: die Reihenteilung (Abstand von Reihe zu Reihe in m) aus Modullänge, Aufständerungswinkel
+    ' und Sonneneinfallswinkel: L·cos(a) + L·sin(a)/tan(s), damit die vordere Reihe die hintere nicht verschattet.
+    Public Function berechneReihenTeilung(ByVal p_Fein As Boolean) As Double
+        If Me.Modul Is Nothing OrElse Me.SonnenEinfallwinkel_grad <= 0 Then Return 0
+        Dim l_m As Double = CDbl(Me.Modul.Laenge_mm) / 1000
+        Dim a As Double = CDbl(m_AufstaenderungsWinkel) * Math.PI / 180
+        Dim s As Double = Me.SonnenEinfallwinkel_grad * Math.PI / 180
+        Return l_m * Math.Cos(a) + l_m * Math.Sin(a) / Math.Tan(s)
+    End Function
+
+    Private Function mt_ReihenTeilungGrob(ByVal p_Fein As Boolean) As Double
+        Return Me.berechneReihenTeilung(p_Fein)
+    End Function
+
+    ' Aus den Aufrufern (ReadXml): weitere Elemente liest das System nicht; Rückgabe False lässt ReadXml sie überspringen.
+    Private Function ReadXmlElement(ByVal p_reader As System.Xml.XmlReader) As Boolean
+        Return False
+    End Function
+#End Region
+
 End Class
 End Namespace
