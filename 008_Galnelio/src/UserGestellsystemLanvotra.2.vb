@@ -198,4 +198,40 @@ Partial Public Class UserGestellsystemLanvotra
     End Sub
 
 
+#Region "Von den Aufrufern abgeleitet"
+    ' Die folgenden Werte und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
+    Public Property TextID As String
+
+    ' Bietet die Lanvotra-Systeme an, die zu Dachart und Eindeckung passen.
+    Private Sub SetVorauswahl(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung)
+        Me.dd_gestellTyp.Items.Clear()
+        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.Lanvotra, p_Dachart, p_Dacheindeckung)
+            Me.dd_gestellTyp.Items.Add(typ)
+        Next
+        If Me.dd_gestellTyp.Items.Count > 0 Then Me.dd_gestellTyp.SelectedIndex = 0
+    End Sub
+
+    ' Den Horizontalschnitt gibt es nur beim Plan-System.
+    Private Sub SystemAnzeigeAnpassen(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_IstPlan As Boolean)
+        Me.CheckBoxHorizontalschnitt.Visible = p_IstPlan
+    End Sub
+
+    ' Bietet die Klemmsysteme passend zum Rahmen des Moduls an.
+    Private Sub SetPVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.comboKlemmsystem.Items.Clear()
+        Dim liste As Global.Lanvotra.Typ.Klemmsystem() = Global.Lanvotra.Typ.Klemmsystem.getKlemmsysteme()
+        If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then liste = Global.Lanvotra.Typ.Klemmsystem.getKlemmsystemeRahmen()
+        If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then liste = Global.Lanvotra.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
+        For Each k As Global.Lanvotra.Typ.Klemmsystem In liste
+            Me.comboKlemmsystem.Items.Add(k)
+        Next
+        If Me.comboKlemmsystem.Items.Count > 0 Then Me.comboKlemmsystem.SelectedIndex = 0
+    End Sub
+
+    ' Die Befestigung wird nur gewählt, wenn es eine gibt.
+    Private Sub BefestigungDisplayMgr()
+        Me.cmbBefestigung.Enabled = Me.cmbBefestigung.Items.Count > 0
+    End Sub
+#End Region
+
 End Class

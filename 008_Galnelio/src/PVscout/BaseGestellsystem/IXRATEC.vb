@@ -169,6 +169,15 @@ Public Class IXRATEC
     End Property
 
     ''' <summary>
+    ''' Aus den Aufrufern: ob das erzeugte Gestellsystem ein ReDuce Stick ist; unter den IXRATEC-Systemen steht keins.
+    ''' </summary>
+    Public ReadOnly Property IstReduceStick() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Ob das erzeugte Gestellsystem ein ReJect BA (Aufständerung Süd) ist (wie Zenlalio.istAufstaenderungBox).
     ''' </summary>
     Public ReadOnly Property IstRejectBA() As Boolean

@@ -49,5 +49,15 @@ Partial Class UserGestellsystem
 
     End Sub
 
+    ' Aus den Aufrufern: wählt den Aufständerungswinkel in der Auswahl, wenn er dort steht.
+    Private Sub setNeigung(ByVal p_Neigung_Grad As Integer)
+        For i As Integer = 0 To Me.comboAustaenderungsWinkel_Grad.Items.Count - 1
+            If CStr(Me.comboAustaenderungsWinkel_Grad.Items(i)) = CStr(p_Neigung_Grad) Then
+                Me.comboAustaenderungsWinkel_Grad.SelectedIndex = i
+                Exit For
+            End If
+        Next
+    End Sub
+
 End Class
 End Namespace

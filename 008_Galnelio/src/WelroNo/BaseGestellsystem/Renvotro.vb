@@ -555,5 +555,12 @@ Public Class Renvotro
 
 #End Region 'Properties
 
+    ' Aus den Aufrufern (Bildschirm Renvotro): die Neigung der Aufständerung ist der Anstellwinkel.
+    Public ReadOnly Property Neigung As Integer
+        Get
+            Return Me.Anstellwinkel_grad
+        End Get
+    End Property
+
 End Class
 End Namespace
