@@ -186,7 +186,7 @@ Namespace PVscout.Dachzeichnung
             If modul Is Nothing Then
                 Return 1
             End If
-            dFlaechenBedarf = modul.Modulflaeche_m2
+            dFlaechenBedarf = modul.Flaeche_qm
 
             Try
                 If Me.BaseGestellsystem IsNot Nothing Then

@@ -893,6 +893,9 @@ Namespace PVscout.Dachzeichnung
         Public Property DachneigungBeruecksichtigen As Boolean
         Public Property Hemmwinkel As Decimal
         Public Property Integer2 As Integer
+        ' Aus den Aufrufern (Erzeugen des Calnovia-Systems beim Lesen): Basisfußschienenlänge und Modulklemmenbreite in mm; 0, bis die Daten sie setzen.
+        Public Property BasisfuesschieneLaenge_mm As Decimal
+        Public Property ModulklemmenBreite_mm As Decimal
 #End Region
 
         ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).

@@ -115,7 +115,7 @@ Namespace PVscout.Dachzeichnung
 
                 If Me.PVModul IsNot Nothing Then
 
-                    dummyModul = CType(Me.PVModul.Clone(), Galnelio.Artikel.PVModul)
+                    dummyModul = CType(CType(Me.PVModul, Galnelio.Artikel.PVModul).Clone(), Galnelio.Artikel.PVModul)
 
                 End If
 

@@ -265,5 +265,15 @@ Namespace PVscout.BaseGestellsystem
             Return False
         End Function
 #End Region
+        ' Aus den Aufrufern (DatenDachzeichnung): der Zuschnitt der Schienen zu den Befestigungspunkten des Dachs;
+        ' geschnitten wird wie ohne Vorgabe reiner Stangenware.
+        Public Function getListeSchienenZugesaegt(ByVal p_ListeSchienen As List(Of Galnelio.Dachzeichnung.Data.Rail), ByVal p_Befestigungspunkte As List(Of Galnelio.Dachzeichnung.Data.RafterPoint)) As List(Of Galnelio.Dachzeichnung.Data.Rail)
+            Return Me.getListeSchienenZugesaegt(p_ListeSchienen, False)
+        End Function
+
+        Public Overloads Function getListeQuerschienenZugesaegt(ByVal p_ListeQuerschienen As List(Of Galnelio.Dachzeichnung.Data.Rail), ByVal p_Befestigungspunkte As List(Of Galnelio.Dachzeichnung.Data.RafterPoint)) As List(Of Galnelio.Dachzeichnung.Data.Rail)
+            Return Me.getListeQuerschienenZugesaegt(p_ListeQuerschienen, False)
+        End Function
+
     End Class
 End Namespace
