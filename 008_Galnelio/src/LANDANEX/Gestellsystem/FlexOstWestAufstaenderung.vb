@@ -1118,5 +1118,8 @@ Namespace LANDANEX.Gestellsystem
 
 #End Region
 
+        ' Aus den Aufrufern: der feste Modulreihenabstand in m; ohne Quelle 0, bis die Daten ihn setzen.
+        Friend c_Modulreihenabstand As Decimal
+
     End Class
 End Namespace

@@ -1146,5 +1146,8 @@ Partial Public Class TritonOstWestAufstaenderung
     End Function
 
 
+    ' Aus den Aufrufern: der Aufständerungswinkel des Ost-West-Systems in Grad; ohne Quelle 0, bis die Daten ihn setzen.
+    Friend c_AufstaenderungWinkel As Decimal
+
 End Class
 End Namespace

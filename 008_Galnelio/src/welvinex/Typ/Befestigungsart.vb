@@ -186,5 +186,10 @@ Namespace welvinex.Typ
 
 #End Region
 
+        ' Aus den Aufrufern (ReadXml/WriteXml): der XML-Tag des Textschlüssels; er trägt seinen eigenen Namen.
+        Private NotInheritable Class Sprache
+            Public Const Dateiname As String = "Dateiname"
+        End Class
+
     End Class
 End Namespace
