@@ -185,5 +185,10 @@ Partial Public Class Unterkonstruktion
 
 #End Region
 
+    ' Aus den Aufrufern: setzt die Werte des neuen Bauteils (wie init des Artikels).
+    Private Sub InitIniSection()
+        Me.init()
+    End Sub
+
 End Class ' Unterkonstruktion
 End Namespace ' Calnovia.Artikel

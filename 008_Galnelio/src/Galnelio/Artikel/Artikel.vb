@@ -34,6 +34,8 @@ Namespace Galnelio.Artikel
         Public Property Aktiv As Boolean = True
         ''' <summary>Schlüssel des XML-Elements der Brandoberfläche, dessen Kinder die Schienen in ihre eigenen Werte lesen.</summary>
         Public Const c_XML_ELEMENT_BRANDOBERFLAECHE As String = "c_XML_ELEMENT_BRANDOBERFLAECHE"
+        ' Aus den Aufrufern (ReadXmlSelect der Unterkonstruktion): der XML-Tag eines verschachtelten Artikels; er trägt seinen eigenen Namen.
+        Public Const IniKeyArtikel As String = "IniKeyArtikel"
         ' Aus den Aufrufern (Artikelbildschirme, Stücklisten): Bezeichnung und Beschreibung als Text.
         Public Property Bezeichnung As String
         Public Property Beschreibung As String

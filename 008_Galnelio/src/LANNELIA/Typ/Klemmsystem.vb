@@ -309,5 +309,9 @@ Partial Public Class Klemmsystem
 
 #End Region
 
+        ' Aus den Aufrufern (Konstruktor): die Grundwerte setzt der Konstruktor gleich danach selbst.
+        Private Sub init()
+        End Sub
+
 End Class
 End Namespace

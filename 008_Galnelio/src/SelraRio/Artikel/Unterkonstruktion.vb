@@ -108,5 +108,10 @@ Namespace SelraRio.Artikel
 
         End Function
 
+        ' Aus den Aufrufern: setzt die Werte des neuen Artikels (wie init des Artikels).
+        Private Shared Sub Initialisieren(ByVal p_Unterkonstruktion As Unterkonstruktion)
+            p_Unterkonstruktion.init()
+        End Sub
+
     End Class
 End Namespace

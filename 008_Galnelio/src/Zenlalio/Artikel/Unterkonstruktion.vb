@@ -202,6 +202,11 @@ Namespace Zenlalio.Artikel
 
 #End Region
 
+    ' Aus den Aufrufern: setzt die Werte des neuen Artikels zurück (wie init des Artikels).
+    Private Sub reset()
+      Me.init()
+    End Sub
+
   End Class
 
 
