@@ -419,4 +419,13 @@ Partial Public Class UserGestellsystemRALLATIX
     End Property
 
 
+    ' Aus den Aufrufern: füllt die Dachhaken des Herstellers in die Auswahl.
+    Private Sub initDachbefestigung(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Object)
+        Me.CmbDachhaken.Items.Clear()
+        For Each h As Global.RALLATIX.Artikel.Haken In ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()
+            Me.CmbDachhaken.Items.Add(h)
+        Next
+        If Me.CmbDachhaken.Items.Count > 0 Then Me.CmbDachhaken.SelectedIndex = 0
+    End Sub
+
 End Class

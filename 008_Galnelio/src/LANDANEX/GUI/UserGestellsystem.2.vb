@@ -171,5 +171,15 @@ Partial Public Class UserGestellsystem
 
 #End Region
 
+    ' Aus den Aufrufern: wählt den Aufständerungswinkel der Variante in der Auswahl, wenn er dort steht.
+    Private Sub AufstaenderungSetzen(ByVal p_Winkel_Grad As Integer)
+        For i As Integer = 0 To Me.AnstellwinkelComboBox.Items.Count - 1
+            If CStr(Me.AnstellwinkelComboBox.Items(i)) = CStr(p_Winkel_Grad) Then
+                Me.AnstellwinkelComboBox.SelectedIndex = i
+                Exit For
+            End If
+        Next
+    End Sub
+
 End Class
 End Namespace
