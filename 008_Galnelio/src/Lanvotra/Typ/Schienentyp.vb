@@ -327,5 +327,14 @@ Namespace Lanvotra.Typ
       Return Not Equals(p_left, p_right)
     End Operator
 
+        ' Aus den Aufrufern (Spannweite im Bildschirm): das Profil des Schienentyps, die erste Schiene dieses Typs in der Datenbank.
+        Public ReadOnly Property Profil As Global.Lanvotra.Artikel.Schiene
+            Get
+                Dim liste = ModDatenbankLanvotra.getSortierteListeVonSchienenZuTyp(Me)
+                If liste Is Nothing OrElse liste.Count = 0 Then Return Nothing
+                Return liste(0)
+            End Get
+        End Property
+
   End Class
 End Namespace

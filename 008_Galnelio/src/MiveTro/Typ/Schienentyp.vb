@@ -270,6 +270,16 @@ Namespace MiveTro.Typ
 			Return Not Equals(p_left, p_right)
 		End Operator
 
+		' Aus den Aufrufern (Bildschirm MiveTro): das Profil des Schienentyps, die erste Schiene dieses Typs in der Datenbank.
+		Public ReadOnly Property Profil As Global.MiveTro.Artikel.Schiene
+			Get
+				For Each s As Global.MiveTro.Artikel.Schiene In ModDatenbankMiveTro.getDatabaseSchieneMiveTro()
+					If Schienentyp.Equals(s.Schienentyp, Me) Then Return s
+				Next
+				Return Nothing
+			End Get
+		End Property
+
 	End Class
 
 End Namespace
