@@ -130,7 +130,6 @@ Namespace Calnovia.Artikel
 			b.Einheit = Me.Einheit
 			b.Verpackungseinheit = Me.Verpackungseinheit
 			b.Bildname = Me.Bildname
-			b.Hakentyp = Me.Hakentyp
 			b.Dachart = Me.Dachart
 			b.Ziegeltyp = Me.Ziegeltyp
 			b.Aktiv = Me.Aktiv
@@ -167,5 +166,29 @@ Namespace Calnovia.Artikel
 			b.m_StatikWerteTabelle = m_StatikWerteTabelle
 			Return b
 		End Function
+		' Aus den Aufrufern (Copy, Bildschirme): Stammdaten des Hakens, gehalten wie gesetzt.
+		Public Property Material As String
+		Public Property Oberflaeche As String
+		Public Property Bildname As String
+		Public Property Dachart As Galnelio.Typ.Dachart
+		Public Property Ziegeltyp As String
+		Public Property IstRastermaß As Boolean
+		Public Property IstVerstaerkbar As Boolean
+		Public Property HalteschraubeMoeglich As Boolean
+		Public Property istMontagehaken As Boolean
+
+		' Aus den Aufrufern: ein Dachhaken ist ein Haken der Hakenfamilien (Standard, Rapid).
+		Public Function istDachhaken() As Boolean
+			Return istHakenStandard() OrElse istRapidHaken() OrElse istRapidHakenVertikal()
+		End Function
+
+		' Aus den Aufrufern: auf der Dacheindeckung befestigt sind Klemmen und Befestiger für Blech- und Flachdächer.
+		Public Function istAufDachEindeckung() As Boolean
+			Return istKlemme() OrElse istTrapez() OrElse istWelldach() OrElse istDoppelWelldach() OrElse istFlachdach()
+		End Function
+
+		' Aus den Aufrufern (Calnovia-Datenbank): die Holzdicke bei Aufdachmontage, gehalten wie gelesen.
+		Public Property AufdachmontageHolzerDicke_mm As String
+
 	End Class
 End Namespace

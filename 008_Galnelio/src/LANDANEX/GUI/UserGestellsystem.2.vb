@@ -127,7 +127,7 @@ Partial Public Class UserGestellsystem
         If gS.GestellsystemBasis IsNot Nothing Then
             ' If the base is not a LANDANEX base, both short-rail checkboxes keep their current
             ' state.
-            vGS = TryCast(p_Gestellsystem.GestellsystemBasis, LANDANEX.Gestellsystem.Basis)
+            vGS = TryCast(gS.GestellsystemBasis, LANDANEX.Gestellsystem.Basis)
 
             If Not vGS Is Nothing Then
                 '0 Grund-/Trägerschiene kurz/lang
@@ -170,6 +170,16 @@ Partial Public Class UserGestellsystem
     End Sub
 
 #End Region
+
+    ' Aus den Aufrufern: wählt den Aufständerungswinkel der Variante in der Auswahl, wenn er dort steht.
+    Private Sub AufstaenderungSetzen(ByVal p_Winkel_Grad As Integer)
+        For i As Integer = 0 To Me.AnstellwinkelComboBox.Items.Count - 1
+            If CStr(Me.AnstellwinkelComboBox.Items(i)) = CStr(p_Winkel_Grad) Then
+                Me.AnstellwinkelComboBox.SelectedIndex = i
+                Exit For
+            End If
+        Next
+    End Sub
 
 End Class
 End Namespace

@@ -888,6 +888,23 @@ Namespace PVscout.Dachzeichnung
 
 #End Region
 
+#Region "Von den Aufrufern abgeleitet (herst13)"
+        ' Aus den Aufrufern (Calnovia-Bildschirme): Vorgaben des Dachs für erzeugeIGestellsystem, gehalten wie gesetzt.
+        Public Property DachneigungBeruecksichtigen As Boolean
+        Public Property Hemmwinkel As Decimal
+        Public Property Integer2 As Integer
+        ' Aus den Aufrufern (Erzeugen des Calnovia-Systems beim Lesen): Basisfußschienenlänge und Modulklemmenbreite in mm; 0, bis die Daten sie setzen.
+        Public Property BasisfuesschieneLaenge_mm As Decimal
+        Public Property ModulklemmenBreite_mm As Decimal
+#End Region
+
+        ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).
+        Public ReadOnly Property Gebaeude As DatenDachzeichnung
+            Get
+                Return Me
+            End Get
+        End Property
+
     End Class
 
 End Namespace
