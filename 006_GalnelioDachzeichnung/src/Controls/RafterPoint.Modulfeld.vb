@@ -1,0 +1,11 @@
+Namespace Controls
+    ' Members the makers' module fields (008 */Modulfeld/) read and set on a fastening point;
+    ' written from those callers, held values.
+    Partial Class RafterPoint
+        Public Property checkAlways As Boolean
+        ' Direction of the rail the point fastens (the fields match it with Rail.istHorizontal).
+        Public Property istHorizontal As Boolean
+        ' A point counts as a fastening until a field marks it invalid.
+        Public Property BefestigungspunktGueltig As Boolean = True
+    End Class
+End Namespace

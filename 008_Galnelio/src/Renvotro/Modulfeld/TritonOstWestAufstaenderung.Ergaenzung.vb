@@ -1,0 +1,170 @@
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Controls
+
+Namespace Renvotro.Modulfeld
+    Partial Public Class TritonOstWestAufstaenderung
+
+        ' Written from its callers (.5.vb): the module field's edges, which the callers multiply by
+        ' 1000 and compare with the roof's edges in mm, so they hold metres like Oben_m/Unten_m.
+        Private ReadOnly Property PVModulObererRand_mm As Double
+            Get
+                Return Me.Oben_m
+            End Get
+        End Property
+        Private ReadOnly Property PVModulUntererRand_mm As Double
+            Get
+                Return Me.Unten_m
+            End Get
+        End Property
+        Private Function getPVModulRechterRand_mm() As Double
+            Return Me.Rechts_m
+        End Function
+        Private Function getPVModulLinkerRand_mm() As Double
+            Return Me.Links_m
+        End Function
+
+        ' Written from its callers (.5.vb): the roof area's four edges in mm; held, 0 until set.
+        Private ReadOnly Property Dachflaeche As DachflaechenRaender = New DachflaechenRaender
+
+        Private Class DachflaechenRaender
+            Public ObererRand_mm As Double
+            Public UntererRand_mm As Double
+            Public RechterRand_mm As Double
+            Public LinkerRand_mm As Double
+        End Class
+
+        ' Written from its callers (.5.vb): the parapet correction and its standard value before
+        ' the Triton rule; held values, 0 until the statics set them.
+        Public Property Attikakorrektur As Double
+        Public Property AttikakorrekturStandard As Double
+
+        ' Written from its callers: the generator unit whose orientation decides the support width
+        ' (the field's first unit).
+        Private ReadOnly Property Generatoreinheit As GeneratorEinheitControl
+            Get
+                For Each einheit As GeneratorEinheitControl In Me.PVGeneratorEinheiten
+                    Return einheit
+                Next
+                Return Nothing
+            End Get
+        End Property
+
+        ' Written from its caller setzeGestellsystem: the three steps it runs. The field holds no
+        ' purlin, rail-fastening or wind-factor data of its own; the steps compute nothing yet.
+        Private Sub SollMittelPfettenAbstandAusrechnen()
+        End Sub
+        Private Sub schienenBefestigungAusrechnen()
+        End Sub
+        Private Sub windFaktorBestimmen()
+        End Sub
+
+    End Class
+End Namespace
+
+Namespace Renvotro.Gestellsystem
+    Partial Public Class TritonOstWestAufstaenderung
+
+        ' Written from the east-west Triton field's callers (Renvotro/Modulfeld/TritonOstWestAufstaenderung*.vb):
+        ' the wind inputs its load calculators take. Held values (0/Nothing until set), except the
+        ' project and its wind zone, which are read where they are.
+        Public ReadOnly Property GestellProjekt As Projekt
+            Get
+                Return g_projekt
+            End Get
+        End Property
+        Public ReadOnly Property Windzone As Integer
+            Get
+                Return g_projekt.Windlastzone.Windzone
+            End Get
+        End Property
+        Public Property IstHochkant As Boolean
+        Public ReadOnly Property Modulart As Galnelio.Artikel.PVModul
+            Get
+                Return Me.Modul
+            End Get
+        End Property
+        Public Property Gebäudehöhe As Double
+        Public Property ModulFlaecheL As Double
+        Public Property VorderkanteL As Double
+        Public Property Windgebiet As Integer
+        Public Property WindlastFaktor As Double
+        Public Property StaendigeLast As Double
+        Public Property Gebäudeart As String
+        Public Property HinderniseP As Double
+        Public Property TerrainP As Double
+        Public Property DachneigungHauptdachW As Double
+        Public Property DachformP As Double
+        Public Property TrauflageF As Double
+        Public Property LastrichtungP As Double
+
+        ' Written from its callers: the support (Stock) width in mm, for the module orientation
+        ' given; held value, 0 until the article data sets it.
+        Public Property StockbreiteF_mm_Wert As Double
+        Public ReadOnly Property StockbreiteF_mm(ByVal p_mitToleranz As Boolean) As Double
+            Get
+                Return Me.StockbreiteF_mm_Wert
+            End Get
+        End Property
+        Public ReadOnly Property StockbreiteF_mm(ByVal p_Ausrichtung As Object, ByVal p_mitToleranz As Boolean) As Double
+            Get
+                Return Me.StockbreiteF_mm_Wert
+            End Get
+        End Property
+
+    End Class
+End Namespace
+
+Namespace Renvotro.Gestellsystem.WindlastBerechnungen
+
+    ' Written from the east-west Triton field's callers: the calculators built from the project, the
+    ' site, the wind zone, the building height and the system's load inputs. The wind zone and the
+    ' building height go to the calculator's own inputs; the rest is held.
+    Partial Friend Class DIN_EN1991_1_4_DE
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_WindlastFaktor As Double, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+    Partial Class OENORM_EN_1991_1_4_A
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_WindlastFaktor As Double, ByVal p_Gebaeudeart As String, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+    Partial Friend Class SIA_261_CH
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+    Partial Class PN_EN_1991_1_4_PL
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_WindlastFaktor As Double, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+    Partial Class DS_EN_1991_1_4_DK
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_WindlastFaktor As Double, ByVal p_Hindernis As Double, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+    Partial Class BS_EN_1991_1_4_GB
+        Public Sub New(ByVal p_Projekt As Object, ByVal p_Standort As Object, ByVal p_KennzahlWindzone As Integer, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Hoehe_m As Double, ByVal p_Windgebiet As Object, ByVal p_WindlastFaktor As Double, ByVal p_Terrain As Double, ByVal p_DachneigungHauptdach As Double, ByVal p_Dachform As Double, ByVal p_Trauflage As Double, ByVal p_Lastrichtung As Double, ByVal p_StaendigeLast As Double)
+            Me.New()
+            Me.KennzahlWindzone = p_KennzahlWindzone
+            Me.DachhoeheInclAttikahoehe_m = p_Gebaeudehoehe_m
+        End Sub
+    End Class
+
+End Namespace
