@@ -23,8 +23,14 @@ Namespace Renvotro.Modulfeld
             Return Me.Links_m
         End Function
 
-        ' Written from its callers (.5.vb): the roof area's four edges in mm; held, 0 until set.
-        Private ReadOnly Property Dachflaeche As DachflaechenRaender = New DachflaechenRaender
+        ' Written from its callers (.5.vb): the roof area's four edges in mm, as the roof elements
+        ' give them.
+        Private ReadOnly Property Dachflaeche As DachflaechenRaender
+            Get
+                Return New DachflaechenRaender With {.ObererRand_mm = Me.RoofElemente.RoofTop_mm, .UntererRand_mm = Me.RoofElemente.RoofBottom_mm,
+                                                     .LinkerRand_mm = Me.RoofElemente.RoofLeft_mm, .RechterRand_mm = Me.RoofElemente.Roofright_mm}
+            End Get
+        End Property
 
         Private Class DachflaechenRaender
             Public ObererRand_mm As Double
@@ -40,9 +46,9 @@ Namespace Renvotro.Modulfeld
 
         ' Written from its callers: the generator unit whose orientation decides the support width
         ' (the field's first unit).
-        Private ReadOnly Property Generatoreinheit As GeneratorEinheitControl
+        Private ReadOnly Property Generatoreinheit As Global.Renvotro.Gestellsystem.GeneratorEinheitControl
             Get
-                For Each einheit As GeneratorEinheitControl In Me.PVGeneratorEinheiten
+                For Each einheit As Global.Renvotro.Gestellsystem.GeneratorEinheitControl In Me.PVGeneratorEinheiten
                     Return einheit
                 Next
                 Return Nothing
@@ -105,12 +111,25 @@ Namespace Renvotro.Gestellsystem
                 Return Me.StockbreiteF_mm_Wert
             End Get
         End Property
-        Public ReadOnly Property StockbreiteF_mm(ByVal p_Ausrichtung As Object, ByVal p_mitToleranz As Boolean) As Double
+        Public ReadOnly Property StockbreiteF_mm(ByVal p_Ausrichtung As Integer, ByVal p_mitToleranz As Boolean) As Double
             Get
                 Return Me.StockbreiteF_mm_Wert
             End Get
         End Property
 
+    End Class
+End Namespace
+
+Namespace Renvotro.Gestellsystem
+    ' Written from its caller (Renvotro/Modulfeld/TritonOstWestAufstaenderung.vb AnzahlStuetzen):
+    ' the orientation of the unit's modules (its first module's).
+    Partial Public Class GeneratorEinheitControl
+        Public ReadOnly Property Ausrichtung As Integer
+            Get
+                If Me.PV_Module Is Nothing OrElse Me.PV_Module.Count = 0 Then Return 0
+                Return Me.PV_Module(0).Ausrichtung
+            End Get
+        End Property
     End Class
 End Namespace
 

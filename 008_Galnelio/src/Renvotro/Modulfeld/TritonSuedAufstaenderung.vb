@@ -329,9 +329,8 @@ Namespace Renvotro.Modulfeld
 
         Private Sub setzeBodenschienen()
 
-            ' Only the first top row number and the first bottom row number are passed on.
             ' Roofelemente must be a RoofElemente, or DirectCast throws.
-            Me.setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, Me.Modulfelddaten.ReiheObenNummern.First, Me.Modulfelddaten.ReiheUntenNummern(False).First, DirectCast(Me.Roofelemente, RoofElemente), Me.BedarfsListe)
+            Me.setzeBodenschienen(Me.Schienen, Me.ModulSpaltenVonLinks, CSng(Me.Gestellsystem.SchienenbreiteEindimensional_m), CSng(Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant)), DirectCast(Me.Roofelemente, RoofElemente), Me.Skalierungsfaktor)
 
         End Sub
 

@@ -1,0 +1,82 @@
+Namespace Renvotro.Modulfeld
+    ' Members the south Triton field calls and that no file declares; written from its callers.
+    Partial Public Class TritonSuedAufstaenderung
+
+        ' Display setting: strong colours for the ballast areas; held.
+        Public Property Kontrastdarstellung As Boolean
+
+        ' The wind-load inputs of the field that the project does not hold (module field length and
+        ' width, the Swiss width, the Danish zone and the British site data); held, 0 until set.
+        Public Class Windlastdaten
+            Public LG As Double
+            Public BG As Double
+            Public BG_CH As Double
+            Public WindlastZoneDK As Double
+            Public WindLastZoneUKTerrain As Double
+            Public WindLastZoneUKCoastal As Boolean
+            Public Cheight As Double
+            Public WindTerrainUK As Double
+            Public WindgradeUK As Double
+            Public UKorientation As Double
+            Public UKAltitude As Double
+            Public UKDistanceToSea As Double
+        End Class
+        Public ReadOnly Property Modulfelddaten As New Windlastdaten
+
+#Region "Zonenstreifen L1 bis L6"
+        ' The strip widths come from the mounting system's own rules (cal_L1_m .. cal_L6_m); the
+        ' variant number picks no other table there.
+        Public Property VarianteNr As Integer
+        Private Function getVarianteNr() As Integer
+            Return Me.VarianteNr
+        End Function
+        Private Function GetL1Wert(ByVal p_Variante As Integer, ByVal p_Hoehe_m As Double, ByVal p_Breite_m As Double) As Double
+            Return Me.Gestellsystem.cal_L1_m(p_Hoehe_m, p_Breite_m)
+        End Function
+        Private Function getL2Wert(ByVal p_Variante As Integer, ByVal p_Hoehe_m As Double, ByVal p_Breite_m As Double) As Double
+            Return Me.Gestellsystem.cal_L2_m(p_Hoehe_m, p_Breite_m)
+        End Function
+        Private Function getWert(ByVal p_Variante As Integer, ByVal p_Hoehe_m As Double, ByVal p_Breite_m As Double) As Double
+            Return Me.Gestellsystem.cal_L3_m(p_Hoehe_m, p_Breite_m)
+        End Function
+        Private Function getWert2(ByVal p_Variante As Integer, ByVal p_Hoehe_m As Double, ByVal p_Tiefe_m As Double) As Double
+            Return Me.Gestellsystem.cal_L4_m(p_Hoehe_m, p_Tiefe_m)
+        End Function
+        Private Function GetL5Wert(ByVal p_Variante As Integer, ByVal p_Hoehe_m As Double, ByVal p_Tiefe_m As Double) As Double
+            Return Me.Gestellsystem.cal_L5_m(p_Hoehe_m, p_Tiefe_m)
+        End Function
+        Private Function getL6Wert(ByVal p_Variante As Integer, ByVal p_Tiefe_m As Double) As Double
+            Return Me.Gestellsystem.cal_L6_m(p_Tiefe_m)
+        End Function
+#End Region
+
+        ' The ground rails of a row stand at equal distances between the outermost two.
+        Private Sub SetzeAbstaendeEquidistant()
+            Dim sortiert As List(Of Galnelio.Dachzeichnung.Controls.Rail) = Me.Schienen.OrderBy(Function(s) s.positionInCM.X).ToList()
+            If sortiert.Count < 3 Then Return
+            Dim links As Single = sortiert.First.positionInCM.X
+            Dim abstand As Single = (sortiert.Last.positionInCM.X - links) / (sortiert.Count - 1)
+            For i As Integer = 1 To sortiert.Count - 2
+                sortiert(i).positionInCM = New System.Drawing.PointF(links + i * abstand, sortiert(i).positionInCM.Y)
+            Next
+        End Sub
+
+        ' The clamps and supports go into the bill of materials by their counts.
+        Private Sub ZeichneEndklemmen(ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, ByVal p_Anzahl As Integer)
+            r_bedarfsListe.AnzahlEndklemmen_St += p_Anzahl
+        End Sub
+        Private Sub ZeichneMittelklemmen(ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, ByVal p_Anzahl As Integer)
+            r_bedarfsListe.AnzahlMittelklemmen_St += p_Anzahl
+        End Sub
+        Private Sub ZeichneStuetzen(ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, ByVal p_Anzahl As Integer)
+            r_bedarfsListe.AnzahlAufstaenderungsStuetzen_St += p_Anzahl
+        End Sub
+
+        ' A module lies on the outer boundary when its centre is in the roof's edge area.
+        Private Function LiegtModulAufDerRandaußenbegrenzung(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Boolean
+            Dim mitte As New System.Drawing.PointF((p_Modul.Left_cm + p_Modul.Right_cm) * 5.0F, (p_Modul.Top_cm + p_Modul.Bottom_cm) * 5.0F)
+            Return Me.Randbereiche.IstInRandbereich(Me.RoofElemente.RoofLeft_mm, Me.RoofElemente.Roofright_mm, Me.RoofElemente.RoofTop_mm, Me.RoofElemente.RoofBottom_mm, mitte)
+        End Function
+
+    End Class
+End Namespace
