@@ -17,6 +17,18 @@ Namespace PVscout.Dachzeichnung
             End Get
         End Property
 
+        ' The size of the drawing's module in m (width across, length along the slope; swapped in
+        ' landscape), whichever module article the field hands in.
+        Public Function GetModulGroesse(ByVal p_Modul As Object) As System.Drawing.SizeF
+            Dim modul As Galnelio.[Interface].Zeichnung.IPVModul = TryCast(p_Modul, Galnelio.[Interface].Zeichnung.IPVModul)
+            If modul Is Nothing Then modul = Me.Modul
+            If modul Is Nothing Then Return System.Drawing.SizeF.Empty
+            Dim breite As Single = CSng(modul.Breite_mm / 1000D)
+            Dim laenge As Single = CSng(modul.Laenge_mm / 1000D)
+            If Me.Querformat Then Return New System.Drawing.SizeF(laenge, breite)
+            Return New System.Drawing.SizeF(breite, laenge)
+        End Function
+
     End Class
 
 End Namespace

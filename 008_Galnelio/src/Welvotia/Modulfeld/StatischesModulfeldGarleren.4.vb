@@ -29,7 +29,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                     '----------------------------------------------------------------------------
                     ' Bügel oben
                     '----------------------------------------------------------------------------
-                    If Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Me.getQuerlattung(modul) IsNot Nothing Then
+                    If Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter AndAlso Me.getQuerlattung(modul) IsNot Nothing Then
 
                         If modul.hatLinkenNachbar AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) IsNot Nothing Then
                             Me.SetzeBuegelStehend(New PointF(modul.Left_cm, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
@@ -49,22 +49,22 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
                             Me.SetzeBuegelStehend(New PointF(modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2 - 6, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
                         End If
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso modul.hatLinkenNachbar AndAlso Not modul.LinkeNachbarn(0).IstPlatzhalter AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) Is Nothing Then
+                    ElseIf Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter AndAlso modul.hatLinkenNachbar AndAlso Not modul.LinkeNachbarn(0).IstPlatzhalter AndAlso Me.getQuerlattung(modul.LinkeNachbarn(0)) Is Nothing Then
 
                         Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatLinkenNachbar Then
+                    ElseIf Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatLinkenNachbar Then
 
                         Dim linksOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(linksOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
-                    ElseIf Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatRechtenNachbar Then
+                    ElseIf Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter AndAlso Not modul.hatRechtenNachbar Then
 
                         Dim rechtsOben As Double = modul.Right_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
                         Me.SetzeBuegelStehend(New PointF(rechtsOben, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2), BuegelVariante.Normal)
 
-                    ElseIf Not Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter Then
+                    ElseIf Not Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter Then
 
                         Dim AnzahlOben As Integer = 1 + Me.ZusatzbuegelHauptdach
                         Dim positionOben As Double = modul.Left_cm - Me.DatenZeichnung.BuegelGroesse.Width * 100 / 2
@@ -92,7 +92,7 @@ Partial Public Class StatischesModulfeldGarleren : Inherits PVscout.Gestellsyste
 
                     End If
 
-                    If Me.DatenZeichnung.BuegelOben AndAlso Not modul.IstPlatzhalter Then
+                    If Me.DatenZeichnung.BuegelOben.Count > 0 AndAlso Not modul.IstPlatzhalter Then
                         Me.setzeZusaetzlicheProfilBuegelOben(modul, modul.Top_cm - Me.DatenZeichnung.BuegelGroesse.Height * 100 / 2)
                     End If
 
