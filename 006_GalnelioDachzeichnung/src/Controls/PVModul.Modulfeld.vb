@@ -11,6 +11,7 @@ Namespace Controls
         Public Property Modulbefestigung As Object
         Public Property Unterkonstruktion As Object
         Public Property Beschreibung As String = String.Empty
+        Public Property cptTyp As Integer
 
         ' The field's edge-area test sets this; the three names the fields read give the same flag.
         Public Property IstInRandbereich As Boolean

@@ -1,0 +1,194 @@
+Namespace Zenlalio.Modulfeld
+
+    ' A drawing point with the offset a ballast label's terminal is placed by.
+    Public Structure PointFEx
+        Public X As Single
+        Public Y As Single
+        Public Sub New(ByVal p_X As Single, ByVal p_Y As Single)
+            Me.X = p_X
+            Me.Y = p_Y
+        End Sub
+    End Structure
+
+    ' Members the TRICF duo south field calls and that no file declares; written from its callers.
+    ' Part counts and inputs with no source in the drawing are held (0/False until set).
+    Partial Public Class TRICFduoSuedAufstaenderung
+
+        ' The module matrix of a rail row: the system's gaps between modules, the module width and
+        ' the expansion joint the row is built with.
+        Public Class ModulMatrix
+            Private ReadOnly m_Feld As TRICFduoSuedAufstaenderung
+            Public Sub New(ByVal p_Feld As TRICFduoSuedAufstaenderung)
+                m_Feld = p_Feld
+            End Sub
+            Public Property Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge
+            Public Function getAbstandHorizontal(ByVal p_Hochkant As Boolean) As Decimal
+                Return m_Feld.Gestellsystem.HorizontalAbstand_m(p_Hochkant)
+            End Function
+            Public Function getAbstandVertikal(ByVal p_Hochkant As Boolean) As Decimal
+                Return m_Feld.Gestellsystem.VertikalAbstand_m(p_Hochkant)
+            End Function
+            ' Width of a module in the row, in m.
+            Public ReadOnly Property Breite As Double
+                Get
+                    Return m_Feld.Gestellsystem.ModulAbmessungEffektiv_m(m_Feld.ModulausrichtungHochkant).Width
+                End Get
+            End Property
+        End Class
+        Private m_ModuleMatrix As ModulMatrix
+        Private ReadOnly Property ModuleMatrixSchienenproReihe As ModulMatrix
+            Get
+                If Me.DatenZeichnung Is Nothing OrElse Me.Gestellsystem Is Nothing Then Return Nothing
+                If m_ModuleMatrix Is Nothing Then m_ModuleMatrix = New ModulMatrix(Me)
+                Return m_ModuleMatrix
+            End Get
+        End Property
+
+        Private ReadOnly Property Ausrichtung As Boolean
+            Get
+                Return Me.ModulausrichtungHochkant
+            End Get
+        End Property
+
+        ' The gaps to the neighbouring modules, in cm, go to the module as its distances in mm.
+        Private Sub setzeModulabstand(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_AbstandHorizontal_cm As Double, ByVal p_AbstandVertikal_cm As Double)
+            p_Modul.ModulAbstand_mm = New System.Drawing.Size(CInt(p_AbstandHorizontal_cm * 10), CInt(p_AbstandVertikal_cm * 10))
+        End Sub
+
+        ' The field dividers: each TRICF module's distances to its neighbours are checked.
+        Private Sub ModulfeldteilerPruefen()
+            If Me.ModuleMatrixSchienenproReihe Is Nothing Then Return
+            Dim vertikal_cm As Double = CDbl(Me.ModuleMatrixSchienenproReihe.getAbstandVertikal(Me.Ausrichtung) * 100D)
+            Dim horizontal_cm As Double = CDbl(Me.ModuleMatrixSchienenproReihe.getAbstandHorizontal(Me.Ausrichtung) * 100D)
+            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                Dim tricf As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+                If tricf IsNot Nothing Then Me.AbstaendePruefen(tricf, vertikal_cm, horizontal_cm)
+            Next
+        End Sub
+
+        ' The expansion joint is held on the row matrix and read where the rails are built.
+        Private Sub dehnungsfugenEintragen()
+        End Sub
+
+        ' Rails, then the modules' areas and their ballast.
+        Private Sub setzeSchienenStuetzenLuecken()
+            Me.setzeBodenschienen()
+            Me.setzeBereicheDerModule()
+            Me.setzeBallastwerte()
+        End Sub
+
+        Public Property hatModuleUnterModulfeld As Boolean
+        Public Property hasKieswanneInModulfeldOrUnter As Boolean
+        Public Property AnzahlModuleinModulfeldUnterModulfeld As Integer
+        Public Property AnzahlVerlängerungstopf As Integer
+        Public Property KiesdrahtgeflechtRollen As Integer
+        Public Property AnzahlKiesWannenecken As Integer
+        Public Property AnzahlKiesWannenlaengsseite As Integer
+        Public Property AnzahlKiesWannenquerseite As Integer
+        Public Property cptTyp As Integer
+        Public Property ModulballastPauschal_kg As Double
+
+        ' One gravel guard per TRICF module.
+        Private ReadOnly Property AnzahlTRICF As Integer
+            Get
+                Return Me.PvModule.Where(Function(m) TypeOf m Is Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF).Count
+            End Get
+        End Property
+
+        Private Function Alu_Aufbaumodul(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Boolean
+            Return TypeOf p_Modul Is Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF
+        End Function
+
+        ' The field's size in m.
+        Private ReadOnly Property Hoehe As Double
+            Get
+                Return Me.MaximaleHoehe_m
+            End Get
+        End Property
+        Private ReadOnly Property Breite As Double
+            Get
+                Return Me.MaximaleBreite_m
+            End Get
+        End Property
+
+        ' The field's size in mm and its free edges for the zone split.
+        Public Class Feldeigenschaften
+            Public Abmessung As System.Drawing.SizeF
+            Public FreierRandHorizontal As Double
+            Public FreierRandVertikal As Double
+        End Class
+        Private ReadOnly Property Modulfeldeigenschaften As Feldeigenschaften
+            Get
+                Return New Feldeigenschaften With {.Abmessung = New System.Drawing.SizeF(CSng(Me.MaximaleBreite_m * 1000), CSng(Me.MaximaleHoehe_m * 1000))}
+            End Get
+        End Property
+        ' The depth of the edge strips (the concave field's edges), as the zone split gives them.
+        Public Class Feldabmessung
+            Public Hoehe_Konkav As Double
+            Public Breite_Konkav As Double
+        End Class
+        Private ReadOnly Property Modulfeldabmessung As Feldabmessung
+            Get
+                Dim zonen As Galnelio.Statik.ZoneEinteilungFlachdach = Me.Randbereiche
+                Return New Feldabmessung With {.Hoehe_Konkav = zonen.LaengeObenUnten, .Breite_Konkav = zonen.LaengeLinksRechts}
+            End Get
+        End Property
+
+        ' A field of one row.
+        Private ReadOnly Property Einreihig As Boolean
+            Get
+                Return Me.ModulReihenVonOben.Count = 1
+            End Get
+        End Property
+
+        ' The lump-sum ballast of a module: no table by area, height and slope exists for the duo
+        ' system, so the held value is taken.
+        Private Function gibModulballast(ByVal p_Gestellsystem As Object, ByVal p_Bereich As Object, ByVal p_Einreihig As Boolean, ByVal p_Gebaeudehoehe_m As Double, ByVal p_ModulUnterkante As Double, ByVal p_DachneigungX As Double, ByVal p_DachneigungY As Double) As Double
+            Return Me.ModulballastPauschal_kg
+        End Function
+
+        ' Marking colours of the ballast areas; no colour values are given anywhere: held.
+        Private Class Farbe
+            Public Shared Property KommissionierplatteSchraubgelenk As System.Drawing.Color
+            Public Shared Property PunkthalterBeschwert As System.Drawing.Color
+            Public Shared Property PVModulPseudo As System.Drawing.Color
+        End Class
+
+        ' The text keys the field asks for (own name as value) and their text.
+        Private Class Sprache
+            Public Const Schienen As String = "Schienen"
+        End Class
+        Private Shared Function R(ByVal p_TextKey As String) As String
+            Return PVscout.Sprache.Sprache.getText(p_TextKey)
+        End Function
+
+    End Class
+
+End Namespace
+
+Namespace PVscout.Gestellsystem.Zenlalio
+
+    ' Written from the TRICF duo south field's callers (Zenlalio/Modulfeld/TRICFduoSuedAufstaenderung.3.vb):
+    ' terrain roughness, module lower edge and roof slopes; held, 0 until set.
+    Partial Public Class TRICFduoSuedAufstaenderung
+        Public Property GelaendeRauigkeitWert As Decimal
+        Public ReadOnly Property GelaendeRauigkeit(ByVal p_mitZuschlag As Boolean) As Decimal
+            Get
+                Return Me.GelaendeRauigkeitWert
+            End Get
+        End Property
+        Public Property ModulUnterkante As Double
+        Public Property DachneigungX As Double
+        Public Property DachneigungY As Double
+    End Class
+
+    ' Written from its caller (TRICFduoSuedAufstaenderung.3.vb): the point the ballast label's
+    ' terminal is drawn at; held.
+    Partial Public Class Ballastierung
+        Public Property Terminal As Global.Zenlalio.Modulfeld.PointFEx
+        Public Sub createTerminal(ByVal p_Punkt As Global.Zenlalio.Modulfeld.PointFEx)
+            Me.Terminal = p_Punkt
+        End Sub
+    End Class
+
+End Namespace
