@@ -31,3 +31,87 @@ Namespace welvinex.Modulfeld
     End Class
 
 End Namespace
+
+Namespace welvinex.Modulfeld
+
+    ' Members the horizontal Sewafix field calls and that no file declares; written from its
+    ' callers. Distances and counts with no source in the drawing are held (0/False until set).
+    Partial Public Class SewafixEinlegeSystemHorizontal
+
+        Private Function istModulInDiagonalenVerschiebung(ByVal p_DiagonaleVerschiebung As Boolean) As Boolean
+            Return True
+        End Function
+
+        Private Function Richtung_hat_kante_auf_seite(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Richtung As Galnelio.Typ.Richtung) As Boolean
+            Return Me.istModulRelevantZumVerlaengern(p_Modul, p_Richtung)
+        End Function
+
+        ' The steps of the layout, with the field's own routines: the system needs no sign-in,
+        ' the rail layer is the ground rails, the fastening points follow the rails, and the
+        ' check of all modules is the cantilever check.
+        Private Sub GestellsystemAnmelden()
+        End Sub
+        Private Sub setzteSchienenLayer()
+            Me.setzeGrundSchienen()
+        End Sub
+        Private Sub setzeMontageSchienenGeradeModulReiheManuell()
+            Me.setzeBefestigungsmittel()
+        End Sub
+        Private Sub AlleStatischenModulePrüfen()
+            Me.kragArmPruefen()
+        End Sub
+
+        Public Property VerbinderEinlegeEinlegeschiene As Integer
+        Public Property VerbinderGrundschieneGrundschiene As Integer
+        Public Property VerbinderGleichRailModulAndererGestell As Integer
+        Public Property VerbinderEinlegeSchieneVonEinlegeschiene As Integer
+        Public Property vxsBefestigungsAbstad As Decimal
+        Public Property AuflastPunkteAbstandAchsenHoehe As Decimal
+        Public Property Auflastpunkte As Integer
+        Public Property Randabstand_cm As Double
+        Public Property DachKonstruktionenMinRand_cm As Double
+        Public Property ModulAbstandHorizontal_m As Double
+        Public Property ModulAbstandVertikal_m As Double
+        Public Property ModulAbstand_cm As Double
+
+    End Class
+
+End Namespace
+
+Namespace PVscout.Gestellsystem.welvinex
+
+    ' Written from the Sewafix field's callers (welvinex/Modulfeld/Sewafix*.vb): held values, the
+    ' minimum fastening distance from the system's minimum distances.
+    Partial Public Class SewafixEinlegeSystemHorizontal
+        Public Property Kabelschacht_m As Double
+        Public Property DiagonaleVerschiebung As Boolean
+        Public Property Sparrenabstand As Decimal
+        Public Property Lattenabstand As Decimal
+        Public Property GestellFeldAbstand_cm As Double
+        Public Property AbstandMittelschienen_cm As Decimal
+        Public Property AbstandModuleUnterkante_cm As Decimal
+        Public Property AnzahlSchienenJeEinlegeSchiene As Integer
+        Public Property AbstandModuleZuSchiene_cmWert As Decimal
+        Public ReadOnly Property AbstandModuleZuSchiene_cm(ByVal p_Hochkant As Boolean) As Decimal
+            Get
+                Return Me.AbstandModuleZuSchiene_cmWert
+            End Get
+        End Property
+        Public ReadOnly Property MinBefestigungsMittelabstand_m(ByVal p_Hochkant As Boolean) As Double
+            Get
+                If p_Hochkant Then Return CDbl(Me.MindestBefestigungsmittelabstandVertikal_m)
+                Return CDbl(Me.MindestBefestigungsmittelabstandHorizontal_m)
+            End Get
+        End Property
+
+        ' The fastening of the system: no hook calculation is set, so the field keeps its own
+        ' minimum.
+        Public Class Befestigungsdaten
+            Public Property Berechnung As Object
+            Public Property IstManuell As Boolean
+            Public Property OhneMindestwert As Boolean
+        End Class
+        Public ReadOnly Property Befestigung As New Befestigungsdaten
+    End Class
+
+End Namespace
