@@ -17,6 +17,28 @@ Namespace PVscout.Dachzeichnung
             End Get
         End Property
 
+        ' The roof members of the drawing, as the fields ask whether they run vertically.
+        Public Class DachkonstruktionenDaten
+            Public Property AusrichtungVertikal As Boolean
+        End Class
+        Public ReadOnly Property Dachkonstruktionen As DachkonstruktionenDaten
+            Get
+                Return New DachkonstruktionenDaten With {.AusrichtungVertikal = Me.DachKonstruktionenAusrichtungVertikal}
+            End Get
+        End Property
+
+        ' The statics of the drawing: no load table is held, so the hook rate is the minimum of
+        ' 1 per m² that the fields fall back to.
+        Public Class Lastberechnungsdaten
+            Public Function getHakenProQm(ByVal p_Modulgewicht As Decimal, ByVal p_Modulmass As Decimal, ByVal p_Schneelast As Decimal, ByVal p_Windlast As Decimal) As Decimal
+                Return 1D
+            End Function
+        End Class
+        Public Class Statikdaten
+            Public ReadOnly Property Lastberechnung As New Lastberechnungsdaten
+        End Class
+        Public ReadOnly Property Statik As New Statikdaten
+
         ' The size of the drawing's module in m (width across, length along the slope; swapped in
         ' landscape), whichever module article the field hands in.
         Public Function GetModulGroesse(ByVal p_Modul As Object) As System.Drawing.SizeF
