@@ -243,7 +243,7 @@ Namespace LANDANEX.Modulfeld
             Call Me.setzeBodenschienen(
                 CType(CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).BeamWidth, Single) / 1000.0F,
                 CType(CType(CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).Haken.Breite_m, Single) / 1000.0F, Single),
-                Me.RoofElemente, Me.DatenZeichnung.mmToPixelY * 10,
+                Me.RoofElemente, Me.Skalierungsfaktor,
                 CType(CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).beamLength_mm, Double) / 1000,
                 Me.Oben_m - CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,
                 Me.Unten_m + CType((CType(Me.Unterkonstruktion, Gestellsystem.FlexOstWestAufstaenderung).OverlapLengthRoof_mm / 2), Double) / 1000,

@@ -1,0 +1,100 @@
+Namespace LANDANEX.Modulfeld
+
+    ' Members the two-layer LANDANEX insertion field calls and that no file declares; written from
+    ' its callers. Values with no source in the drawing are held (0/False until set).
+    Partial Public Class EinlegesystemZweilagig
+
+        ' The roof type is the drawing's roof construction.
+        Private ReadOnly Property Dachtyp As Galnelio.Typ.Dachkonstruktion
+            Get
+                Return Me.DatenZeichnung.DachkonstruktionTyp
+            End Get
+        End Property
+
+        Private ReadOnly Property Massstab As Single
+            Get
+                Return Me.Skalierungsfaktor
+            End Get
+        End Property
+
+        ' The system's fastener: free to place when it fastens directly on the roof covering; its
+        ' width in cm from the system's fastener size.
+        Public Class Befestigungsmitteldaten
+            Public Property Haken As LANDANEX.Artikel.Haken
+            Public Property Breite As Double
+            Public Function istFreiPositionierbar(ByVal p_Dachtyp As Galnelio.Typ.Dachkonstruktion) As Boolean
+                Return Me.Haken IsNot Nothing AndAlso Me.Haken.istBefestigungDirektAufDacheindeckung()
+            End Function
+        End Class
+        Private ReadOnly Property Befestigungsmittel As Befestigungsmitteldaten
+            Get
+                Return New Befestigungsmitteldaten With {.Haken = Me.Gestellsystem.Befestigungsmittel,
+                                                         .Breite = Me.Gestellsystem.Befestigungsmittelabmessung_m.Width * 100}
+            End Get
+        End Property
+
+        ' Fastening on the rafters is fastening along the roof members.
+        Private Sub setzeBefestigungsmittelAufSparren()
+            Me.setzeBefestigungsmittelNachDK()
+        End Sub
+
+        ' The crossing points stay where the roof members cross the rails; none is moved.
+        Private Sub DkKreuzungsPunkteVerlaengern()
+        End Sub
+
+        ' Every module's frame height is accepted.
+        Private Function istModulZulaessig(ByVal p_Rahmenhoehe_mm As Decimal) As Boolean
+            Return True
+        End Function
+
+        Public Property MinRandabstand As Double
+        Public Property GrundschienenVertikal As Boolean
+        Public Property istNachtraeglichesEinlegemodulFeld As Boolean
+        Public Property anzahlSchienenverbinder As Integer
+        Public Property anzahlKreuzverbinder As Integer
+
+        ' The module data the layout starts from: the drawing module's size, the system's gaps and
+        ' its statics (none held: the field keeps its minimum hook rate).
+        Public Class Grundlagendaten
+            Public Class Systemdaten
+                Public Property Statik As Object
+                Public Property Kassettendach As Boolean
+                Public Property IstKurzschienenGestellsystem As Boolean
+            End Class
+            Private ReadOnly m_Gestellsystem As LANDANEX.Gestellsystem.EinlegesystemZweilagig
+            Public Sub New(ByVal p_Gestellsystem As LANDANEX.Gestellsystem.EinlegesystemZweilagig)
+                m_Gestellsystem = p_Gestellsystem
+            End Sub
+            Public Property Rahmenhoehe_mm As Decimal
+            Public Property Breite_mm As Decimal
+            Public Property Laenge_mm As Decimal
+            Public Property LeistungParallelesStringSet As Decimal
+            Public ReadOnly Property Gestellsystem As New Systemdaten
+            Public Function getAbstandHorizontal_m(ByVal p_Hochkant As Boolean) As Decimal
+                Return m_Gestellsystem.HorizontalAbstand_m(p_Hochkant)
+            End Function
+        End Class
+        Private ReadOnly Property GrundlagenDatenModul As Grundlagendaten
+            Get
+                Dim daten As New Grundlagendaten(Me.Gestellsystem)
+                daten.Breite_mm = Me.ModulTyp.Abmessungen.Breite_mm
+                daten.Laenge_mm = Me.ModulTyp.Abmessungen.Laenge_mm
+                Return daten
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
+
+Namespace LANDANEX.Gestellsystem
+    ' Written from the two-layer insertion field's callers (LANDANEX/Modulfeld/EinlegesystemZweilagig.2.vb):
+    ' insertion-rail width in m and rail overhang; held, 0 until set.
+    Partial Public Class EinlegesystemZweilagig
+        Public Property EinlegeschienenBreite As Decimal
+        Public Property Ueberstand As Decimal
+        Public Function getEinlegeschienenBreite(ByVal p_Dachtyp As Galnelio.Typ.Dachkonstruktion) As Decimal
+            Return Me.EinlegeschienenBreite
+        End Function
+    End Class
+End Namespace
