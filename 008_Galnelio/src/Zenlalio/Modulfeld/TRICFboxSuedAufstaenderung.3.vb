@@ -92,7 +92,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
             ' assigned.
             If PV.Statikdaten IsNot Nothing Then
                 powerzehrBallast.Ballast_kg = Math.Round(ballast_kg, 2)
-                powerzehrBallast.Beschriftung = Uebersetzung.getText("")
+                powerzehrBallast.Zusatz = Uebersetzung.getText("")
             End If
             powerzehrBallast.KennzeichnungsFarbe = farbe
 

@@ -1,0 +1,128 @@
+Namespace Zenlalio.Modulfeld
+
+    ' Members the TRICF box east-west field calls and that no file declares; written from its
+    ' callers. Counts and spacings with no source in the drawing are held (0 until set).
+    Partial Public Class TRICFboxOstWestAufstaenderung
+
+        ' A unit starts a column or row when its gap to the upper/left neighbour is more than the
+        ' regular one.
+        Private Class EinrueckstandOben
+            Public Const Bündig As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
+        End Class
+        Private Class EinrueckstandLinks
+            Public Const Bündig As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Normal
+        End Class
+
+        ' The module's field data mark its area.
+        Private Sub setzeBereichDesModuls(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_Daten As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten)
+            p_Modul.Modulfelddaten = p_Daten
+        End Sub
+
+        ' The clamp of a TRICF module fastens the roof's module.
+        Private Sub SetzeTricfKlemmenInModul(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Klemme As Object)
+            p_Modul.Modulbefestigung = p_Klemme
+        End Sub
+
+        ' Steps whose parts the field does not lay as drawing elements (supports of a unit,
+        ' expansion joints, supports, clamps): they change nothing; the supports are counted from
+        ' the units.
+        Private Sub setzeGenerarorEinheitStuetzen(ByVal p_Einheit As Object, ByVal p_Laenge As Double, ByVal p_Breite As Double)
+        End Sub
+        Private Sub setzeDehnungsfugen()
+        End Sub
+        Private Sub setzeStuetzen()
+        End Sub
+        Private Sub setzeKlemmen()
+        End Sub
+
+        Public Property AnzahlSchienenKurz As Integer
+        Public Property AnzahlSchienenLang As Integer
+        Public Property QuerAbstandHorizontal_mm As Double
+        Public Property QuerAbstandVertikal_mm As Double
+
+        ' No cut list is held: no smallest mounting rail is found, and the second ground-rail
+        ' pattern lays nothing without one.
+        Private Class Schnittoptimierung
+            Public Shared Function KleinsteMontageschiene(ByVal p_Schienentyp As Object) As Galnelio.Dachzeichnung.Controls.Rail
+                Return Nothing
+            End Function
+        End Class
+        Private Sub setzeBodenschienenMuster2(ByVal p_Montageschiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_KurzeSchiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByVal p_EinrueckungProzent As Double)
+            If p_Montageschiene Is Nothing OrElse p_KurzeSchiene Is Nothing Then Return
+            Me.setzeModulschienen()
+        End Sub
+
+    End Class
+
+End Namespace
+
+Namespace PVscout.Gestellsystem.Zenlalio
+
+    ' Written from the TRICF box fields' callers (Zenlalio/Modulfeld/TRICFbox*.vb): module size by
+    ' orientation from the effective module size, the spacings from the system's gaps; the short
+    ' rail type is held.
+    Partial Public Class TRICFboxOstWestAufstaenderung
+        Public Property TypeKurzeSchiene As Object
+        Public ReadOnly Property PVModulSize(ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
+            Get
+                Return Me.ModulAbmessungEffektiv_m(p_Hochkant)
+            End Get
+        End Property
+        ' Module length and width in cm.
+        Public ReadOnly Property Laenge(ByVal p_Hochkant As Boolean) As Decimal
+            Get
+                Return CDec(Me.ModulAbmessungEffektiv_m(p_Hochkant).Height * 100)
+            End Get
+        End Property
+        Public ReadOnly Property Breite(ByVal p_Hochkant As Boolean) As Decimal
+            Get
+                Return CDec(Me.ModulAbmessungEffektiv_m(p_Hochkant).Width * 100)
+            End Get
+        End Property
+        Public Class Abstandsdaten
+            Public zusatzAbstandZwischenAllenModulen As Single
+        End Class
+        Public ReadOnly Property AbstandsDatenFuerModulabstandFaktor100(ByVal p_Hochkant As Boolean) As Abstandsdaten
+            Get
+                Return New Abstandsdaten With {.zusatzAbstandZwischenAllenModulen = CSng(Me.VertikalAbstand_m(p_Hochkant))}
+            End Get
+        End Property
+        Public ReadOnly Property AbstandsDatenFuerModulabstandHorizontalFaktor100(ByVal p_Hochkant As Boolean) As Abstandsdaten
+            Get
+                Return New Abstandsdaten With {.zusatzAbstandZwischenAllenModulen = CSng(Me.HorizontalAbstand_m(p_Hochkant))}
+            End Get
+        End Property
+    End Class
+
+    ' Written from the TRICF box south field's callers (TRICFboxSuedAufstaenderung*.vb): the
+    ' support distances front/back in cm and the ballast of a module (no table by area, zones and
+    ' counts is held: the held value is given); held, 0 until set.
+    Partial Public Class TRICFboxSuedAufstaenderung
+        Public Property AbstandVorne_cm As Decimal
+        Public Property AbstandHinten_cm As Decimal
+        Public Property BallastProModul_kg As Double
+        Public Function getAbstandVorne(ByVal p_Modul As Object) As Decimal
+            Return Me.AbstandVorne_cm
+        End Function
+        Public Function getAbstandHinten(ByVal p_Modul As Object) As Decimal
+            Return Me.AbstandHinten_cm
+        End Function
+        Public Function getBallast_kg(ByVal p_Bereich As BasisGestellZenlalio.Bereich, ByVal p_mitRueckwand As Boolean, ByVal p_Gebaeudehoehe_m As Double, ByVal p_Windlastzone As Object, ByVal p_Schneelastzone As Object, ByVal p_Gelaendekategorie As Object, ByVal p_AnzahlStuetzen As Integer, ByVal p_AnzahlModule As Integer) As Double
+            Return Me.BallastProModul_kg
+        End Function
+    End Class
+
+End Namespace
+
+Namespace Zenlalio.Dachzeichnung.Controls
+    ' Written from the TRICF fields' callers: the module's statics record, its ballast record and
+    ' its clamp; held (Nothing until set).
+    Partial Public Class PVModulTRICF
+        Public Property Statikdaten As Object
+        Public Property pwZehrBallast As PVscout.Gestellsystem.Zenlalio.Ballastierung
+        Public Property TRICFKlemme As Object
+        Public Function getTRICFKlemme() As Object
+            Return Me.TRICFKlemme
+        End Function
+    End Class
+End Namespace
