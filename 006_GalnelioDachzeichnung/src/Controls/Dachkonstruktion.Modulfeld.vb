@@ -32,3 +32,35 @@ Namespace Controls
 
     End Class
 End Namespace
+
+Namespace Controls
+    ' The occupancy of a roof member in one direction, per index (cm): held ranges, 0 where none
+    ' is set (written from the LANDANEX two-layer insertion field, 008 LANDANEX/EinlegesystemZweilagig.vb).
+    Public Class Belegung
+        Public ReadOnly Property Minima As New List(Of Double)
+        Public ReadOnly Property Maxima As New List(Of Double)
+        Public Function minimum(ByVal p_Index As Integer) As Double
+            If p_Index < 0 OrElse p_Index >= Me.Minima.Count Then Return 0
+            Return Me.Minima(p_Index)
+        End Function
+        Public Function maximum(ByVal p_Index As Integer) As Double
+            If p_Index < 0 OrElse p_Index >= Me.Maxima.Count Then Return 0
+            Return Me.Maxima(p_Index)
+        End Function
+    End Class
+
+    Partial Class Dachkonstruktion
+        Public ReadOnly Property XBelegungEingabe As New Belegung
+        Public ReadOnly Property YBelegungEingabe As New Belegung
+        Public ReadOnly Property XBelegung As New Belegung
+        Public ReadOnly Property YBelegung As New Belegung
+        Public Property istBelegbarEingabe As Boolean
+        Public Property fellRails As Boolean
+        Public Function getXBelegung(ByVal p_mitEingabe As Boolean) As Belegung
+            Return Me.XBelegung
+        End Function
+        Public Function getYBelegung(ByVal p_mitEingabe As Boolean) As Belegung
+            Return Me.YBelegung
+        End Function
+    End Class
+End Namespace

@@ -27,6 +27,13 @@ Namespace Controls
             End Get
         End Property
 
+        ' The rail's position across its run (its top edge in cm), as the fields compare rails by it.
+        Public ReadOnly Property Y As Single
+            Get
+                Return Me.positionInCM.Y
+            End Get
+        End Property
+
         Public ReadOnly Property Laenge As Double
             Get
                 Return Me.Laenge_m

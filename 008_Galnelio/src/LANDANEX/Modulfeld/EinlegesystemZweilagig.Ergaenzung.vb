@@ -47,6 +47,28 @@ Namespace LANDANEX.Modulfeld
             Return True
         End Function
 
+        ' Inputs of the free ground-rail layout (LANDANEX/EinlegesystemZweilagig.vb): held values.
+        Public Property isDachkonstruktionEingabe As Boolean
+        Public Property isDkAnzahlGesetzt As Boolean
+        Public Property SchieneneigeneDACHVERSATZZugeben As Boolean
+        Public Property det_dk_min_belegung As Double
+        Public Property det_dk_min_belegung_eingabe As Double
+        Public Property det_bis_dk_maximaler_grundschienenabstand As Double
+        Public Property detMindestBelegungDachfache As Double
+        Public Property detMindestBelegungDachflaecheEingabe As Double
+
+        ' The ground rails' faults are the modules' cantilevers over them.
+        Private Sub fehlersucheGrundschienen()
+            Me.kragArmPruefen()
+        End Sub
+
+        ' Whether the ground rails run along the roof members, as the drawing gives it.
+        Private Class CalculationHelper
+            Public Shared Function isGrundschienenParalellZurDk(ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_Hochkant As Boolean) As Boolean
+                Return p_DatenZeichnung.GrundschienenParallelZurDk(p_Hochkant)
+            End Function
+        End Class
+
         Public Property MinRandabstand As Double
         Public Property GrundschienenVertikal As Boolean
         Public Property istNachtraeglichesEinlegemodulFeld As Boolean
@@ -93,6 +115,7 @@ Namespace LANDANEX.Gestellsystem
     Partial Public Class EinlegesystemZweilagig
         Public Property EinlegeschienenBreite As Decimal
         Public Property Ueberstand As Decimal
+        Public Property Dachziegelueberstand_cm As Decimal
         Public Function getEinlegeschienenBreite(ByVal p_Dachtyp As Galnelio.Typ.Dachkonstruktion) As Decimal
             Return Me.EinlegeschienenBreite
         End Function
