@@ -264,5 +264,22 @@ Partial Public Class Schiene
 
 #End Region
 
+    ' Aus den Aufrufern (Übernahme in eine Galnelio-Schiene): Stammdaten der Schiene, gehalten wie gesetzt.
+    Public Property Materialnummer As String
+    Public Property Bruttogewicht_in_kg As Double
+    Public Property Nettogewicht_in_kg As Double
+    Public Property Masseinheit As String
+    Public Property Artikeltyp As String
+    Public Property ProfilTyp As String
+
+    ' Aus den Aufrufern: Länge (die Schienenlänge), Breite und Höhe des Querschnitts in mm.
+    Public ReadOnly Property Laenge_mm As Double
+        Get
+            Return Me.SchienenLaenge_mm
+        End Get
+    End Property
+    Public Property Breite_mm As Double
+    Public Property Hoehe_mm As Double
+
 End Class
 End Namespace

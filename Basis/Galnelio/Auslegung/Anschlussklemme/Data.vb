@@ -13,6 +13,16 @@ Namespace Galnelio.Auslegung.Anschlussklemme
         Public Property MPPT As Integer
         Public Property PVModul As Object
 
+        ''' <summary>
+        ''' Die Stelle der Klemme in den Eingängen der Verschaltung, ihr MPP-Tracker, unter der die Verkabelung
+        ''' (ModPVscout.55) Lage und Modul der Klemme nachschlägt. Geschrieben aus den Aufrufern.
+        ''' </summary>
+        Public ReadOnly Property ArrayIndex As Integer
+            Get
+                Return MPPT
+            End Get
+        End Property
+
         ''' <summary>Das Modul der Klemme unter dem Namen, unter dem die Auslegungszeile es liest.</summary>
         Public ReadOnly Property Modul As Object
             Get
@@ -31,6 +41,15 @@ Namespace Galnelio.Auslegung.Anschlussklemme
         ''' Spannungsabfall und Wirkwiderstand der Leitung an der Klemme, wie die Spannungsfall-Rechnung
         ''' der Verkabelung (ModPVscout.54) sie liest; 0, solange sie keiner setzt.
         ''' </summary>
+        ' Geschrieben nach den Aufrufern (GUI/Auslegung/UserAuslegungItem.15.vb): der Tooltiptext
+        ' der Klemme, den die Auslegung setzt.
+        Public Property ToolTippText As String = String.Empty
+
+        ''' <summary>Die Belegung der Klemme als Text: Stränge x Module je Strang (z. B. "2 x 12").</summary>
+        Public Function getBeschreibung() As String
+            Return AnzStrings.ToString() & " x " & AnzModuleProString.ToString()
+        End Function
+
         Public Property Spannungsabfall As Decimal
         Public Property Wirkwiederstand As Decimal
 
