@@ -34,7 +34,7 @@ Partial Public Class FrmKundendaten
         End If
         Dim ofdKundendaten As New OpenFileDialog With {.InitialDirectory = csiGlobalsShared.KundendatenPfad, .Filter = m_toString(Galnelio.Sprache.SPR.KundendatenMM.ID)}
 
-        If ofdKundendaten.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If ofdKundendaten.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             Dim fileStreamKunde As System.IO.FileStream = Nothing
             Try

@@ -28,3 +28,13 @@ Partial Public Class FrmKundendaten
     End Sub
 
 End Class
+
+' Written from its callers (FrmKundendaten.4.vb buImport_Click): the folder of the customer data
+' files, in the user's data folder and named after itself.
+Public NotInheritable Class csiGlobalsShared
+    Public Shared ReadOnly Property KundendatenPfad As String
+        Get
+            Return System.IO.Path.Combine(ModPfadangaben.getPfadAnwenderDaten(), "Kundendaten")
+        End Get
+    End Property
+End Class

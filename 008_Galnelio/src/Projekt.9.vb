@@ -117,7 +117,7 @@ Partial Public Class Projekt
                 ' first string, for example 40 V × 20 = 800 V. The current is the module current
                 ' at the maximum temperature times the number of strings. The circuit must have at
                 ' least one string here.
-                lFreischalter = GibPassendenFreischalter(
+                lFreischalter = ModPVscout.getDCFreischalterAusDB(
                     CDbl(p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Generator.GibMaxSpannung(GibMinimaleTemperatur(), 1000D, False) * New Decimal(p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Straenge(0).AnzahlModule)),
                     CDbl(p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Generator.GibMaxStrom(GibMaximaleTemperatur(), 1000D, False) * New Decimal(p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Straenge.Count)),
                     p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).DCFreischalter.Anzahl, False, True)

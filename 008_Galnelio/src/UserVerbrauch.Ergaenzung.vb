@@ -6,7 +6,6 @@ Partial Public Class UserVerbrauch
     Private Sub ladeVerbrauch()
         If ModPVscout.g_projekt Is Nothing Then Return
         Me.tbGesamtverbauchJahr.setValue(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
-        _lastValueConsumption = CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
         Me.cbAkkuBeachten.Checked = ModPVscout.g_projekt.Verbrauch_Akku_Beachten
     End Sub
 
