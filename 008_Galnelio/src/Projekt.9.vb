@@ -166,14 +166,14 @@ Partial Public Class Projekt
                         If lKabelImKomb.Streckentyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
                             ' A connection lead is listed as the run itself: one piece per circuit
                             ' occurrence, with the run length as the unit length.
-                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex)), New Decimal(lKabelImKomb.Laenge), lKabelImKomb, p_DachID), True)
+                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex)), New Decimal(lKabelImKomb.EinfacheLaenge_m), lKabelImKomb, p_DachID), True)
                         ElseIf lKabelImKomb.Streckentyp = Galnelio.Typ.Strecke.METERWARE Then
                             ' Meterware: Plus- und Minusleitung
-                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex) * 2) * lKabelImKomb.Laenge, Decimal.One, lKabelImKomb.Kabelartikel, p_DachID), True)
+                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex) * 2) * lKabelImKomb.EinfacheLaenge_m, Decimal.One, lKabelImKomb.Kabel, p_DachID), True)
                         Else
                             ' Other cable types are listed as two pieces per circuit occurrence,
                             ' one plus and one minus, each of the run length.
-                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex) * 2), New Decimal(lKabelImKomb.Laenge), lKabelImKomb.Kabelartikel, p_DachID), True)
+                            addArtikelZuStueckliste(billingKombination, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex) * 2), New Decimal(lKabelImKomb.EinfacheLaenge_m), lKabelImKomb.Kabel, p_DachID), True)
                         End If
                     Next
                 Next
