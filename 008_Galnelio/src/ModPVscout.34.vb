@@ -264,9 +264,9 @@ Partial Public Module ModPVscout
         If p_StandortIDKomplett = "" Then
             ' CType throws if the returned object is not Rohdaten; only Nothing leads to the early
             ' return.
-            rohdaten = CType(getStandort(g_projekt.Standort.IDKomplett), ALVAVEL.Ertrag.Rohdaten)
+            rohdaten = CType(getRohdatenAusDB(g_projekt.Standort.IDKomplett), ALVAVEL.Ertrag.Rohdaten)
         Else
-            rohdaten = CType(getStandort(p_StandortIDKomplett), ALVAVEL.Ertrag.Rohdaten)
+            rohdaten = CType(getRohdatenAusDB(p_StandortIDKomplett), ALVAVEL.Ertrag.Rohdaten)
         End If
         If rohdaten Is Nothing Then
             Return Nothing
@@ -276,8 +276,8 @@ Partial Public Module ModPVscout
         uebergabe.Rohdaten = New Galnelio.WetSynService.Rohdaten
         uebergabe.Rohdaten.Wolkenverteilung = rohdaten.Wolkenverteilung
         uebergabe.Rohdaten.Standortkoordinaten = rohdaten.Standortkoordinaten
-        uebergabe.Rohdaten.Einstrahlungen = getValues(rohdaten.Einstrahlungen)
-        uebergabe.Rohdaten.Temperaturen = getValues(rohdaten.Temperaturen)
+        uebergabe.Rohdaten.Einstrahlungsdaten = getValues(rohdaten.Einstrahlungen)
+        uebergabe.Rohdaten.Temperaturwerte = getValues(rohdaten.Temperaturen)
 
         uebergabe.ZeitschritteParameter = New Galnelio.WetSynService.ZeitschritteParameter
         ' Fixed values: albedo 0.2, tilt and orientation 0, i.e. a horizontal surface.
@@ -291,7 +291,7 @@ Partial Public Module ModPVscout
         If uebergabe.ZeitschritteParameter.Startjahr Is Nothing Then
             uebergabe.ZeitschritteParameter.Startjahr = CStr(1)
         End If
-        uebergabe.ZeitschritteParameter.Hoehe = CDbl(rohdaten.Hoehe)
+        uebergabe.ZeitschritteParameter.HoeheUeberNormalNull = CDbl(rohdaten.HNN)
         ' The synthesis covers a single year.
         uebergabe.ZeitschritteParameter.AnzahlJahre = 1
 
