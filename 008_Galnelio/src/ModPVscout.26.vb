@@ -264,9 +264,9 @@ Partial Public Module ModPVscout
             For Each dat As Lastprofil_Datasets In Lastgaenge
                 If dat.Jahr = p_Jahr Then
                     For Each LP As Lastprofil_Data In dat.ArrayLastprofil
-                        If LP.Lastprofil IsNot Nothing Then
-                            If LP.Lastprofil.Kopfdaten IsNot Nothing Then
-                                If LP.Lastprofil.Kopfdaten.Profil.Equals(p_Profil) Then
+                        If LP.LastprofilBasics IsNot Nothing Then
+                            If LP.LastprofilBasics.Profil IsNot Nothing Then
+                                If LP.LastprofilBasics.Profil.key.Equals(p_Profil) Then
                                     p_res = LP
                                     Exit For
                                 End If
