@@ -828,6 +828,30 @@ Partial Public Module ModPVscout
 
 #End Region
 
+#Region "Erweiterungen (ModPVscout.45, 63)"
+
+    ' Written from its callers (ModPVscout.45: the synthetic load profile of the project, CType(..., Profil)
+    ' .GetLastprofil(Jahresverbrauch)): the load curve of that profile from the load-curve database for
+    ' the project's data year, scaled to the annual consumption; Nothing when the database has none.
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function GetLastprofil(ByVal p_Profil As Galnelio.Berechnung.Elektrik.Lastprofil.Profil, ByVal p_Jahresverbrauch_kWh As Decimal) As Lastprofil_Data
+        Dim jahr As String = String.Empty
+        If g_projekt IsNot Nothing AndAlso g_projekt.Lastprofil_Datenjahr IsNot Nothing Then jahr = g_projekt.Lastprofil_Datenjahr
+        Dim lastgang As Lastprofil_Data = getLastgangAusDB(p_Profil, jahr)
+        If lastgang Is Nothing Then Return Nothing
+        Return lastgang.skalieren(CDbl(p_Jahresverbrauch_kWh))
+    End Function
+
+    ' Written from its callers (ModPVscout.63: a reference to a roof area with the drawing's tag and window
+    ' handle): the roof drawing control of the view, whose handle the reference keeps.
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function getTag(ByVal p_Ansicht As GUI.PVGenerator.UserDachZeichnung) As System.Windows.Forms.Control
+        If p_Ansicht Is Nothing Then Return Nothing
+        Return p_Ansicht.Dachzeichnung
+    End Function
+
+#End Region
+
 End Module
 
 ' Written from its callers (GUI/UserFilterWechselrichter: ZusatzFunktion.EINSPEISE_REGELUNG): the additional

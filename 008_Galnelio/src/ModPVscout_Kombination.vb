@@ -289,3 +289,16 @@ Namespace Galnelio.Auslegung.Kombination
     End Class
 
 End Namespace
+
+Namespace Galnelio.Typ
+
+    ''' <summary>
+    ''' Die Modelle der DC-Optimierer, nach denen die Optimiererdatenbank ein Modell sucht
+    ''' (ModPVscout.46: DatabaseAktualisieren.getArtikelByModel, verglichen mit DCOptimizer.Typ).
+    ''' Geschrieben aus den Aufrufern.
+    ''' </summary>
+    Public Enum DCOptimizerModel
+        SOLAREDGE_P_3TH
+    End Enum
+
+End Namespace
