@@ -312,7 +312,7 @@ Partial Public Module ModPVscout
         Dim lEinstrahlungsFile As System.IO.StreamReader = _
             getKlartextStream("SummeneinstrahlungMonatsweise.txt", _
                               g_projekt.MyConfig.DatenbankOrdner, _
-                              g_projekt.MyConfig.registrySubOrder)
+                              g_projekt.MyConfig.registrySubOrder).Stream
         Dim lEinstrahlungswerte() As Decimal = leseDezimalWerte(lEinstrahlungsFile)
         If lEinstrahlungsFile IsNot Nothing Then
             lEinstrahlungsFile.Close()

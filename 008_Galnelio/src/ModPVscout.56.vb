@@ -79,11 +79,11 @@ Partial Public Module ModPVscout
 
         If getProjekt().Gestell Is Nothing Then Return
 
-        If Not getProjekt().Gestell.isQuerformatMoeglich(getProjekt().Dach) Then
+        If Not getProjekt().Gestell.QuermontageMoeglich(getProjekt().Dach.Dachkonstruktion) Then
             addMsg(up(), querACP)
         End If
 
-        If Not getProjekt().Gestell.isLaengsformatMoeglich(getProjekt().Dach) Then
+        If Not getProjekt().Gestell.HochkantmontageMoeglich(getProjekt().Dach.Dachkonstruktion) Then
             addMsg(up(), langesACP)
         End If
 

@@ -244,15 +244,15 @@ Partial Public Module ModPVscout
       Dim li_Das_Dachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung
       Dim li_DachRechteckArray() As System.Drawing.PointF
 
-      ' r_tester becomes True only if every roof is present and the first point of its draw area
-      ' has X > 0. The first failing roof sets False and leaves at once. With an empty list
+      ' r_tester becomes True only if every roof is present and its drawn area (its extent in mm,
+      ' Dachflaeche) has a width > 0. The first failing roof sets False and leaves at once. With an empty list
       ' r_tester keeps the caller's value.
       For Each li_Das_Dachzeichnung In g_projekt.DaecherListe
          If li_Das_Dachzeichnung Is Nothing Then
             r_tester = False
             Exit Sub
          End If
-         li_DachRechteckArray = li_Das_Dachzeichnung.RoofElement1.DrawArea.Points
+         li_DachRechteckArray = New System.Drawing.PointF() {New System.Drawing.PointF(li_Das_Dachzeichnung.Dachflaeche.Width, li_Das_Dachzeichnung.Dachflaeche.Height)}
          If li_DachRechteckArray Is Nothing OrElse li_DachRechteckArray(0).X <= 0 Then
             r_tester = False
             Exit Sub
