@@ -756,13 +756,6 @@ Partial Public Module ModPVscout
         Return geeignet
     End Function
 
-    ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.4): the factor the system's yield is
-    ' damped with, which the yield functions take as p_mitDaempfung_Faktor: the project's curtailment
-    ' factor, as every other caller hands there.
-    Public Function getSystemverluste() As Double
-        Return getAbriegelungsfaktor()
-    End Function
-
     ' Written from its callers: the monthly distribution of the yield as a bar picture of the size given:
     ' each month's share of the year, in proportion to the site's monthly mean irradiance.
     Public Function GetDiagrammMonatsverteilungDesErtrages(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer) As System.Drawing.Image
