@@ -154,6 +154,7 @@ Namespace Galnelio.Auslegung.Kombination
         Private ReadOnly m_Zeitschritt_h As Double
         Private ReadOnly m_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
         Private m_Ergebnis As Data
+        Private m_Verlauf As AkkuSimulation
 
         Public Sub New(ByVal p_Kombination As Data, ByVal p_Erzeugungslastgang As List(Of Double), ByVal p_Speicher As List(Of Galnelio.Interface.Elektrik.IPvSpeicher), ByVal p_ZeitschritteinheitMinuten As Double, ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data, ByVal p_ZielEigenverbrauch As Double, ByVal p_ZielAutarkie As Double, ByVal p_MultiThread As Boolean, ByVal p_Verluste As Double, ByVal p_hatWr100 As Boolean)
             m_Kombination = p_Kombination
@@ -165,6 +166,7 @@ Namespace Galnelio.Auslegung.Kombination
 
         Public Sub Berechne()
             m_Ergebnis = Nothing
+            m_Verlauf = Nothing
             If m_Kombination Is Nothing OrElse m_Erzeugung Is Nothing OrElse m_Lastgang Is Nothing OrElse m_Lastgang.Werte Is Nothing OrElse m_Zeitschritt_h <= 0 Then Return
 
             Dim pvSpeicher As Galnelio.Artikel.PvSpeicher = TryCast(m_Speicher, Galnelio.Artikel.PvSpeicher)
@@ -181,6 +183,7 @@ Namespace Galnelio.Auslegung.Kombination
 
             Dim ladung_Wh, erzeugung_Wh, verbrauch_Wh, direkt_Wh, entladen_Wh, einspeisung_Wh, bezug_Wh, verlust_Wh As Double
             Dim schritte As Integer = Math.Min(m_Erzeugung.Count, m_Lastgang.Werte.Length)
+            Dim verlauf As New AkkuSimulation(schritte)
             For i As Integer = 0 To schritte - 1
                 Dim pv As Double = Math.Max(0, m_Erzeugung(i)) * m_Zeitschritt_h
                 Dim last As Double = 0
@@ -203,7 +206,15 @@ Namespace Galnelio.Auslegung.Kombination
                 verlust_Wh += entladen / entladeWirkungsgrad - entladen
                 entladen_Wh += entladen
                 bezug_Wh += bedarf - entladen
+
+                verlauf.Erzeugungslastkurve_W(i) = pv / m_Zeitschritt_h
+                verlauf.Ergebnis.Lastgangdaten(i) = last / m_Zeitschritt_h
+                verlauf.Ergebnis.m_Aufgenommen_W(i) = laden / m_Zeitschritt_h
+                verlauf.Ergebnis.m_Abgegeben_W(i) = entladen / m_Zeitschritt_h
+                verlauf.Ergebnis.m_PVDirekt_W(i) = direkt / m_Zeitschritt_h
+                verlauf.Ergebnis.EigenverbrauchFehl_W(i) = (bedarf - entladen) / m_Zeitschritt_h
             Next
+            m_Verlauf = verlauf
 
             m_Ergebnis = m_Kombination
             m_Ergebnis.PVSpeicher = pvSpeicher
@@ -225,6 +236,80 @@ Namespace Galnelio.Auslegung.Kombination
         Public Function GetErgebnisAutakieGrad(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
             Return m_Ergebnis
         End Function
+
+        ' Written from its callers (GUI/PVSpeicher: the storage filter and presentation): the result for a
+        ' kind of consumer, the best one (one storage is calculated, so its result), the list of results,
+        ' and the course of the simulation step by step (W per step).
+        Public Function getErgebnis(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
+            Return m_Ergebnis
+        End Function
+
+        Public Function getBestesErgebnis(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
+            Return m_Ergebnis
+        End Function
+
+        Public Function GetErgebnisListe(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As List(Of Data)
+            Dim liste As New List(Of Data)
+            If m_Ergebnis IsNot Nothing Then liste.Add(m_Ergebnis)
+            Return liste
+        End Function
+
+        Public Function GetErgebnisListeAkkuSimulation() As List(Of AkkuSimulation)
+            Dim liste As New List(Of AkkuSimulation)
+            If m_Verlauf IsNot Nothing Then liste.Add(m_Verlauf)
+            Return liste
+        End Function
+
+        ''' <summary>Der Verlauf einer Speicherrechnung: die Erzeugung je Schritt und die Leistungen des Ergebnisses (W).</summary>
+        Public Class AkkuSimulation
+            Public Erzeugungslastkurve_W As Double()
+            Public Ergebnis As AkkuSimulationsErgebnis
+
+            Public Sub New(ByVal p_Schritte As Integer)
+                ReDim Erzeugungslastkurve_W(Math.Max(0, p_Schritte) - 1)
+                Ergebnis = New AkkuSimulationsErgebnis(p_Schritte)
+            End Sub
+        End Class
+
+        ''' <summary>
+        ''' Die Leistungen je Schritt (W): vom Speicher aufgenommen und abgegeben, von der PV direkt verbraucht,
+        ''' der Verbrauch, den weder PV noch Speicher decken (EigenverbrauchFehl_W), und der Verbrauch selbst.
+        ''' Die Rechnung unterscheidet die Verbraucher nicht, jede Art bekommt dieselben Werte.
+        ''' </summary>
+        Public Class AkkuSimulationsErgebnis
+            Friend m_Aufgenommen_W As Double()
+            Friend m_Abgegeben_W As Double()
+            Friend m_PVDirekt_W As Double()
+            Public EigenverbrauchFehl_W As Double()
+            Public Lastgangdaten As Double()
+
+            Public Sub New(ByVal p_Schritte As Integer)
+                Dim n As Integer = Math.Max(0, p_Schritte) - 1
+                ReDim m_Aufgenommen_W(n)
+                ReDim m_Abgegeben_W(n)
+                ReDim m_PVDirekt_W(n)
+                ReDim EigenverbrauchFehl_W(n)
+                ReDim Lastgangdaten(n)
+            End Sub
+
+            Public ReadOnly Property LeistungAufgenommenAkku_W(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Double()
+                Get
+                    Return m_Aufgenommen_W
+                End Get
+            End Property
+
+            Public ReadOnly Property LeistungAbgegebenAkku_W(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Double()
+                Get
+                    Return m_Abgegeben_W
+                End Get
+            End Property
+
+            Public ReadOnly Property LeistungAbgegebenPV_W(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Double()
+                Get
+                    Return m_PVDirekt_W
+                End Get
+            End Property
+        End Class
 
     End Class
 
