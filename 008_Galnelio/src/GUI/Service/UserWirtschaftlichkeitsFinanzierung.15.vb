@@ -182,13 +182,13 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' Bank-Konverter auslesen
         Dim konvListe As New List(Of Kreditkondition)
         g_SerializerDatenbanken.startDeSerialize(Of List(Of Konverter.Kreditkondition))(Galnelio.Helper.IO.CombinePathAndFileName(
-                                               getPfadWirtschaftlichkeitDaten(), "Bank.conv"), konvListe, enumSerialisationType.XML, ExtensionName)
+                                               getPfadWirtschaftlichkeitDaten(), "Bank.conv"), konvListe, Galnelio.Helper.XML.enumSerialisationType.XML, ExtensionName)
 
 
         ' Bank auslesen
         Dim listeProjektcontext As New List(Of Kreditkondition)
         g_SerializerDatenbanken.startDeSerialize(Of List(Of Konverter.Kreditkondition))(Galnelio.Helper.IO.CombinePathAndFileName(
-                                               getPfadWirtschaftlichkeitDaten(), "Bank.projectcontext"), listeProjektcontext, enumSerialisationType.XML, ExtensionName)
+                                               getPfadWirtschaftlichkeitDaten(), "Bank.projectcontext"), listeProjektcontext, Galnelio.Helper.XML.enumSerialisationType.XML, ExtensionName)
 
         ' If deserialisation leaves the list Nothing, an empty list is used so that the merge and
         ' the caller never see Nothing.

@@ -123,12 +123,12 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
             Kreditsumme += m_Credits(i).Betrag
 
-            If m_Credits(i).Variante IsNot Nothing Then
-                If m_Credits(i).Variante.Finanzierungsanteil <> 0 Then
+            If m_Credits(i).GetVariante() IsNot Nothing Then
+                If m_Credits(i).GetVariante().Finanzierungsanteil <> 0 Then
                     ' A loan covering Finanzierungsanteil percent implies the investment it
                     ' finances, e.g. Betrag 80000 at 80 gives 100000. Loans without a variant or
                     ' with a zero share add nothing, which also avoids dividing by zero.
-                    KreditInvestition += m_Credits(i).Betrag * 100 / m_Credits(i).Variante.Finanzierungsanteil
+                    KreditInvestition += m_Credits(i).Betrag * 100 / m_Credits(i).GetVariante().Finanzierungsanteil
                 Else
                     KreditInvestition += 0
                 End If

@@ -100,6 +100,84 @@ Namespace GUI.Service
 
         Private WithEvents KreditAuswahl As New KreditAuswahlBereich
 
+        ' Aus den Aufrufern in UserWirtschaftlichkeitsFinanzierung.8/.15 geschrieben.
+
+        ''' <summary>Die Dateiendung, die an die Namen der Bankdateien gehängt wird: sie tragen ihre Endung schon.</summary>
+        Private Const ExtensionName As String = ""
+
+        ''' <summary>Fehler der Seite kommen ins Fehlerprotokoll.</summary>
+        Private Sub Log(ByVal p_Text As String)
+            Galnelio.Log.Log.Add(p_Text)
+        End Sub
+
+        ''' <summary>Die manuell eingegebene Vergütung (ct/kWh), die die Seite zeigt (gehalten).</summary>
+        Private m_ManuelleVerguetung As Decimal
+        Private Sub InitManuelleVerguetungen(ByVal p_Verguetung_ct As Decimal)
+            m_ManuelleVerguetung = p_Verguetung_ct
+        End Sub
+
+        ''' <summary>Zeigt den Hinweis zur Zusatzrendite zum EEG (Anlagen ab 2008).</summary>
+        Private Sub InitZusatzrenditeZumEEG()
+            Me.lbZusatzrenditeZumEEG_AfA_Neu2009.Visible = (Me.GetSelektiertesJahr() >= 2008)
+        End Sub
+
+        ''' <summary>Der Ja/Nein-Wert eines Schalter-Labels (in seinem Tag).</summary>
+        Private Function getValue(ByVal p_Label As Galnelio.Controls.LabelLanguage) As Boolean
+            Return p_Label.Tag IsNot Nothing AndAlso CBool(p_Label.Tag)
+        End Function
+        Private Sub setValue(ByVal p_Label As Galnelio.Controls.LabelLanguage, ByVal p_Wert As Boolean)
+            p_Label.Tag = p_Wert
+        End Sub
+
+        ''' <summary>Der Text eines Eingabefelds.</summary>
+        Private Function getText(ByVal p_Feld As System.Windows.Forms.Control) As String
+            Return p_Feld.Text
+        End Function
+        ''' <summary>Der Text zu einer Textnummer oder einem Textschlüssel.</summary>
+        Private Function getText(ByVal p_TextNr As Integer) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextNr)
+        End Function
+        Private Function getText(ByVal p_TextKey As String) As String
+            Return Galnelio.Sprache.Sprache.getText(p_TextKey)
+        End Function
+        Private Sub setText(ByVal p_Feld As System.Windows.Forms.Control, ByVal p_Text As String)
+            p_Feld.Text = p_Text
+        End Sub
+
+        ''' <summary>Während die Seite ihre Werte lädt, wird nichts nachgerechnet.</summary>
+        Private ReadOnly Property setSilent As Boolean
+            Get
+                Return m_ByInit
+            End Get
+        End Property
+
+        ''' <summary>Rechnet die Wirtschaftlichkeit der Seite nach: Investitionssumme, Eigen- und Fremdkapital.</summary>
+        Private Sub AktualisiereWirtschaftlichkeit()
+            Me.AktualisierenInvestitionssumme()
+        End Sub
+
+        ''' <summary>Das Ergebnis der Kapitalaufteilung: die reduzierte Rendite.</summary>
+        Private Sub BerechneErgebnis()
+            Me.BerechneReduziertenErtrag()
+        End Sub
+
+        ''' <summary>Die Leistungsminderung der Seite wird neu gezeigt.</summary>
+        Private Sub LeistungsminderungProzent()
+            Me.labLeistungsminderung.Refresh()
+        End Sub
+
+        ''' <summary>Übernimmt die Kredite der Seite ins Projekt.</summary>
+        Private Sub SpeichereKredite()
+            If m_Credits Is Nothing OrElse m_Projekt Is Nothing Then Return
+            m_Projekt.Wirtschaftlichkeit.Finanzierung.KreditListe = New List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kredit)(m_Credits)
+        End Sub
+
+        ''' <summary>Ordnet die Seite nach hinzugekommenen Controls neu an.</summary>
+        Private Sub ZeichnenGUI()
+            Me.PerformLayout()
+            Me.Refresh()
+        End Sub
+
     End Class
 
 End Namespace
