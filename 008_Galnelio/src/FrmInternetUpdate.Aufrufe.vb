@@ -65,4 +65,32 @@ Partial Public Class FrmInternetUpdate
         End Get
     End Property
 
+    ' Die Adressen, die der Aufrufer übergibt (Server, Datenbanken, Standorte), gehalten.
+    Private m_WebAdressen As String = String.Empty
+    Private m_DatenbankAdresse As String = String.Empty
+    Private m_StandortAdresse As String = String.Empty
+
+    ''' <summary>
+    ''' Aus dem Aufrufer (ModPVscout.24 performUpdate) geschrieben: der Dialog für p_Owner mit Titel, der
+    ''' Lizenz, mit der er sich beim Server meldet, den Adressen, und welche Aktualisierungen er anbietet.
+    ''' </summary>
+    Public Sub New(ByVal p_Owner As System.Windows.Forms.Form, ByVal p_Titel As String, ByVal p_Lizenz As Galnelio.Lizenz.Lizenz,
+                   ByVal p_WebAdressen As String, ByVal p_ProxyAdresse As String, ByVal p_DatenbankAdresse As String,
+                   ByVal p_ProgrammUpdate As Boolean, ByVal p_ProgrammVersionImInternet As Object,
+                   ByVal p_DatenbankUpdate As Boolean, ByVal p_StandortUpdate As Boolean, ByVal p_StandortAdresse As String)
+        MyBase.New()
+        Me.InitializeComponent()
+        Me.Owner = p_Owner
+        If Not String.IsNullOrEmpty(p_Titel) Then Me.Title = p_Titel
+        s_license = p_Lizenz
+        m_WebAdressen = p_WebAdressen
+        m_DatenbankAdresse = p_DatenbankAdresse
+        m_StandortAdresse = p_StandortAdresse
+        If Not String.IsNullOrEmpty(p_ProxyAdresse) Then Me.setProxy(New System.Net.WebProxy(p_ProxyAdresse))
+        If p_ProgrammVersionImInternet IsNot Nothing Then m_remoteVersionsString = CStr(p_ProgrammVersionImInternet)
+        If Me.cbProgrammUpdate IsNot Nothing Then Me.cbProgrammUpdate.Enabled = p_ProgrammUpdate
+        If Me.cbDatenbankUpdate IsNot Nothing Then Me.cbDatenbankUpdate.Enabled = p_DatenbankUpdate
+        If Me.cbStandortUpdate IsNot Nothing Then Me.cbStandortUpdate.Enabled = p_StandortUpdate
+    End Sub
+
 End Class
