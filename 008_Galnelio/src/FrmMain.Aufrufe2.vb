@@ -135,6 +135,19 @@ Partial Public Class FrmMain
         Me.Refresh()
     End Sub
 
+    ''' <summary>Die Wetterdaten des Standorts: das synthetische Testreferenzjahr der Wetterdatensynthese.</summary>
+    Friend Class Wetterdaten
+        ''' <summary>Die Zeitschritte der Synthese (ohne Synthese leere Reihen).</summary>
+        Public Function getSynhTRY() As Galnelio.WetterdatenSynthese.Data.Zeitschritte.ZeitschritteRueckgabe
+            Dim l_Dienst As New Galnelio.WetSynService.service
+            Dim l_Ergebnis As New Galnelio.WetterdatenSynthese.Data.Zeitschritte.ZeitschritteRueckgabe
+            l_Dienst.Inject(l_Ergebnis)
+            l_Dienst.GetZeitschritteFuenfZehnMinuten(Nothing)
+            Return l_Ergebnis
+        End Function
+    End Class
+    Friend ReadOnly Property Wetter As New Wetterdaten
+
     ''' <summary>Ob die Dokumentnummer des geöffneten Projekts angezeigt wird: ja, wenn eins geöffnet ist.</summary>
     Friend ReadOnly Property DoknummerDesAktuellenProjektesAnzeigen As Boolean
         Get
