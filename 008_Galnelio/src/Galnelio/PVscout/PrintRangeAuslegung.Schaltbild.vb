@@ -245,5 +245,16 @@ Partial Public Class PrintRangeAuslegung
         PrintEngine.doPrintText(Druckhelfer.getText(Messages.Strang), m_fontArial8Regular, New RectangleF(m_randLinks, m_CursorY, m_AuslegungSchaltbildWidth, m_AuslegungImRahmenOffsetTopFuerBeschriftung), If(p_rechts, PrintEngine.Alignment.RechtsMitte, PrintEngine.Alignment.MiddleLeft))
     End Sub
 
+    ''' <summary>Die Höhe des Zeichens eines Verteilers im Schaltbild: die Höhe, die das Schaltbild seinen Teilen lässt.</summary>
+    Private Function getVerteilerHoehe() As Single
+        Return berechneMaximaleHoehe()
+    End Function
+
+    ''' <summary>Die Anzahl der DC-Freischalter der Verschaltung (0 ohne Freischalterstufe).</summary>
+    Private Function GetAnzahlDCTrennschalter(ByVal p_verschaltung As Galnelio.Auslegung.Verschaltung) As Integer
+        If p_verschaltung Is Nothing OrElse p_verschaltung.DCFreischalter Is Nothing Then Return 0
+        Return p_verschaltung.DCFreischalter.Count
+    End Function
+
 End Class
 End Namespace

@@ -370,17 +370,17 @@ Partial Public Class PrintRangeDCPlan
             ' operation" then moves from entry 3 to entry 1, and the grey bar lands on a different
             ' line.
             If p_PVModul IsNot Nothing Then
-                returnList.Add(p_PVModul.Hersteller)
+                returnList.Add(DirectCast(p_PVModul, Galnelio.Artikel.PVModul).Hersteller)
                 returnList.Add(p_PVModul.Typ)
             End If
             returnList.Add(PrintEngine.getText("Characteristic for safe operation (at STC)"))
-            returnList.Add(String.Format(PrintEngine.getText("Number of modules: {0}"), m_Verschaltung.getAnzahlModuleAufInternerVerschaltungen(p_InterneVerschaltungIndex)))
+            returnList.Add(String.Format(PrintEngine.getText("Number of modules: {0}"), m_Verschaltung.getModulAnzahl(p_InterneVerschaltungIndex)))
 
             ' With a single string in the whole array, the string count comes from this wiring
             ' index and the module count from the array maximum.
             If m_Verschaltung.ArrAnschlussklemmen.getAnzahlStraenge() = 1 Then
                 ''' If only one String add modules per String
-                returnList.Add(String.Format(PrintEngine.getText("{0} string with {1} modules"), m_Verschaltung.getAnzahlStaengeanInternerVerschaltungen(p_InterneVerschaltungIndex), m_Verschaltung.ArrAnschlussklemmen.getMaxAnzahlModuleProString))
+                returnList.Add(String.Format(PrintEngine.getText("{0} string with {1} modules"), m_Verschaltung.getStrangAnzahl(p_InterneVerschaltungIndex), m_Verschaltung.ArrAnschlussklemmen.getMaxAnzahlModuleProString))
             ElseIf m_Verschaltung.ArrAnschlussklemmen.getMaxAnzahlModuleProString() = m_Verschaltung.ArrAnschlussklemmen.getMinAnzahlModuleProString() Then
                 ''' Strings have the same amount of modules
                 returnList.Add(String.Format(PrintEngine.getText("{0} strings with {1} modules"), m_Verschaltung.ArrAnschlussklemmen.getAnzahlStraenge(), m_Verschaltung.ArrAnschlussklemmen.getMaxAnzahlModuleProString()))
@@ -459,7 +459,7 @@ Partial Public Class PrintRangeDCPlan
             returnList.Add(String.Format(PrintEngine.getText("Isc = {0} A"), "V" & dblIsc_str.ToString("F1") & "A"))
             ' Power uses the module count of the whole array times this type's Pmpp, divided by
             ' 1000 for kWp. For example, 24 × 400 W = 9600 W, which prints as 9.6.
-            returnList.Add(String.Format(PrintEngine.getText("Pstc = {0} kWp"), "V" & Decimal.Divide(m_Verschaltung.ArrAnschlussklemmen.getAnzahlModule(False) * p_PVModul.Pmpp_W, 1000).ToString("F1")))
+            returnList.Add(String.Format(PrintEngine.getText("Pstc = {0} kWp"), "V" & Decimal.Divide(m_Verschaltung.ArrAnschlussklemmen.getAnzahlModule() * p_PVModul.Pmpp_W, 1000).ToString("F1")))
         End If
 
 

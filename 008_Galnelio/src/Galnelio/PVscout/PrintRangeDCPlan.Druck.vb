@@ -2,8 +2,10 @@ Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDCPlan
 
     ' Die Teile des DC-Plans, von ihren Aufrufern (druckeDCAnschlussplan) her geschrieben: je Aufbau
-    ' der Verschaltung die Zeichnung, die der Plan für ihn schon hat; mehrere gleiche Wechselrichter
-    ' zeichnet der Plan wie einen (ihre Anzahl steht in den Kenndaten).
+    ' der Verschaltung die Kette ihrer Teile (Generator, Y-Stecker, Modulverteiler, DC-Freischalter,
+    ' Wechselrichter) als beschriftete Kästen, von links nach rechts durch die Leitung verbunden;
+    ' mehrere gleiche Wechselrichter zeichnet der Plan wie einen (ihre Anzahl steht in den
+    ' Kenndaten).
 
     ''' <summary>
     ''' Wie viele Stränge der Plan einzeln zeichnet: ein Platz je Verteiler der ersten Stufe und je
@@ -13,11 +15,29 @@ Partial Public Class PrintRangeDCPlan
         Return p_MaxAnzahlVerteilerErsteStufe + 2
     End Function
 
-    ''' <summary>Die Kenndaten des Wechselrichters (seine Beschriftung) im Bereich, über der Höhe p_yUnten.</summary>
+    ''' <summary>Die Kenndaten des Wechselrichters (seine Beschriftung) im Bereich, Zeile für Zeile über der Höhe p_yUnten.</summary>
     Private Sub druckeKenndaten(ByVal p_rect As RectangleF, ByVal p_yUnten As Single)
-        Dim hoehe As Single = Math.Max(0, p_yUnten - p_rect.Top)
-        If hoehe <= 0 Then Return
-        ZeicheneStringInRechteck(getWRUnterBeschriftung(p_rect), New RectangleF(p_rect.Left, p_rect.Top, p_rect.Width, hoehe))
+        Dim y As Single = p_rect.Top
+        For Each zeile As String In getWRUnterBeschriftung(p_rect)
+            Dim hoehe As Single = PrintEngine.measureString(zeile, m_fontArial8Regular).Height
+            If y + hoehe > p_yUnten Then Exit For
+            PrintEngine.doPrintText(zeile, m_fontArial8Regular, New RectangleF(p_rect.Left, y, p_rect.Width, hoehe), Galnelio.Druck.PrintEngine.Alignment.LinksOben)
+            y += hoehe
+        Next
+    End Sub
+
+    ''' <summary>Die Kette der Teile als Kästen gleicher Breite mit Lücken, mittig im Bereich, durch die Leitung verbunden.</summary>
+    Private Sub zeichneKette(ByVal p_rect As RectangleF, ByVal p_teile As String())
+        If p_teile Is Nothing OrElse p_teile.Length = 0 Then Return
+        Dim breite As Single = p_rect.Width / (p_teile.Length * 2 - 1)
+        Dim hoehe As Single = Math.Min(breite, p_rect.Height / 3)
+        Dim mitteY As Single = p_rect.Top + p_rect.Height / 2
+        For i As Integer = 0 To p_teile.Length - 1
+            Dim kasten As New RectangleF(p_rect.Left + i * 2 * breite, mitteY - hoehe / 2, breite, hoehe)
+            PrintEngine.doPrintRectangle(m_Druck_DCAnschlussplan_Pen, kasten)
+            PrintEngine.doPrintText(PrintEngine.getText(p_teile(i)), m_fontArial8Regular, kasten, Galnelio.Druck.PrintEngine.Alignment.Mitte)
+            If i > 0 Then PrintEngine.doPrintLine(m_Druck_DCAnschlussplan_Pen, kasten.Left - breite, mitteY, kasten.Left, mitteY)
+        Next
     End Sub
 
     ''' <summary>Y-Stecker und DC-Freischalter ohne Modulverteiler, mehrere Wechselrichter.</summary>
@@ -25,9 +45,9 @@ Partial Public Class PrintRangeDCPlan
         druckeEinzelverteiler(p_rect, p_Verschaltung)
     End Sub
 
-    ''' <summary>Y-Stecker und DC-Freischalter ohne Modulverteiler: Generator, Freischalter, Wechselrichter.</summary>
+    ''' <summary>Y-Stecker und DC-Freischalter ohne Modulverteiler.</summary>
     Private Sub druckeEinzelverteiler(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        druckeVerschaltungPVGundDCFundWR(p_rect, p_Verschaltung)
+        zeichneKette(p_rect, New String() {"PVGenerator", "YStecker", "DCFreischalter", "Wechselrichter"})
     End Sub
 
     Private Sub druckeYSteckerMehrereWR(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
@@ -36,7 +56,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Y-Stecker ohne Freischalter und Modulverteiler.</summary>
     Private Sub druckeYStecker(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        druckeVerschaltungPVGUndYSTUndMVUndWR(p_rect, p_Verschaltung)
+        zeichneKette(p_rect, New String() {"PVGenerator", "YStecker", "Wechselrichter"})
     End Sub
 
     Private Sub druckeModulverteilerMehrereWR(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
@@ -45,7 +65,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Modulverteiler mit DC-Freischalter.</summary>
     Private Sub druckeModulverteiler(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        druckeVerschaltungPVGUndMVUndWR(p_rect, p_Verschaltung)
+        zeichneKette(p_rect, New String() {"PVGenerator", "Modulverteiler", "DCFreischalter", "Wechselrichter"})
     End Sub
 
     Private Sub druckeStraengeMehrereWR(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
@@ -54,7 +74,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Die Stränge über Modulverteiler zum Wechselrichter.</summary>
     Private Sub druckeStraenge(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        druckeVerschaltungPVGUndMVUndWR(p_rect, p_Verschaltung)
+        zeichneKette(p_rect, New String() {"PVGenerator", "Modulverteiler", "Wechselrichter"})
     End Sub
 
 End Class
