@@ -146,7 +146,7 @@ Partial Public Class UserAuslegungAlternative
 	End Sub
 
 	Private Sub butAuslegungUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		 Dim antwort As MsgBoxResult = ModMsgBox.MsgBox(CStr(ModSprache.getText("UebernehmeAuslegung")), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "", 0UI, CUShort(0), 0)
+		 Dim antwort As MsgBoxResult = ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText("UebernehmeAuslegung")), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "", 0UI, CUShort(0), 0)
 		 If antwort = MsgBoxResult.Yes Then
 			  ' The event gets the chosen combination before the project's alternatives are
 			  ' cleared below.
