@@ -8,4 +8,9 @@ Public Enum enumDachModus
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
     GRUNDFLAECHE
+    ' Written from its callers (ModPVscout.58 g_dlgMain_RoofSelectedChanged): the roof is being edited.
+    Bearbeiten
+    none
+    ''' <summary>Jede andere Ebene (die Prüfungen der Dachzeichnung in 008 fragen nach ihr).</summary>
+    SONSTIGE
 End Enum

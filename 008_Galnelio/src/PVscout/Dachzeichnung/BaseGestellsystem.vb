@@ -434,5 +434,23 @@ LBL_EXIT:
         Public Overrides Function ToString() As String
             Return GestellsystemHersteller
         End Function
+        ' Aus den Aufrufern: der Neigungswinkel des Systems ist sein Anstellwinkel.
+        Public ReadOnly Property Neigungswinkel As Integer
+            Get
+                Return Me.Anstellwinkel_grad
+            End Get
+        End Property
+
+        ' Aus den Aufrufern (Bildschirme): die Montagezeit des Systems, gehalten wie gesetzt.
+        Public Property MontageZeit As Decimal
+
+        ' Aus den Aufrufern: die Höhe der Aufständerung ist die Gesamthöhe des Systems in mm (0 ohne System).
+        Public ReadOnly Property AufstaenderungHoehe As Double
+            Get
+                If Me.IGestellsystem Is Nothing Then Return 0
+                Return Me.IGestellsystem.GesamtHoehe_mm
+            End Get
+        End Property
+
     End Class
 End Namespace
