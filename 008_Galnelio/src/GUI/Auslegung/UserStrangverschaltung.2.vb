@@ -63,7 +63,7 @@ Namespace GUI.Auslegung
 
                 ' If no drawing has been loaded yet, m_DatenDachzeichung is Nothing here and the
                 ' empty Catch ends the method, so colouring is skipped.
-                If Not m_DatenDachzeichung.IstVerschaltet Then
+                If m_DatenDachzeichung.getAnzahlModuleVerschaltet() = 0 Then
                     ' A drawing that is not wired yet is wired from the left on load; existing
                     ' wiring is kept.
                     StarteAutomatik(Galnelio.Typ.Richtung.LINKS, False)
@@ -87,7 +87,7 @@ Namespace GUI.Auslegung
 
             ' Existing strings are cleared first, so each run replaces the previous wiring instead
             ' of adding to it.
-            m_DatenDachzeichung.LoescheStrangverschaltung()
+            m_DatenDachzeichung.SetzeGesamteStrangVerschaltungZurueck()
 
             Dim kombinationsDetails As SortedList(Of Integer, List(Of Galnelio.Dachzeichnung.Data.Dachzeichnung.stangVerschaltungKombinationsDetailObjekt)) = _
                 Galnelio.Dachzeichnung.Data.Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails(CType(m_Kombinationen, Galnelio.[Interface].Strangverschaltung.Kombination.IData))
@@ -98,15 +98,15 @@ Namespace GUI.Auslegung
                 If m_DatenDachzeichung.PvModule(modulAusrichtung).Count > 0 Then
                     ' CInt rounds the computed power to a whole number before the combination
                     ' lookup.
-                    Dim leistung As Integer = CInt(m_DatenDachzeichung.PvModule(modulAusrichtung)(0).BerechneLeistung(m_DatenDachzeichung.Einstrahlung))
-                    ' The combination is picked from the first module's power and the roof area;
+                    Dim leistung As Integer = CInt(CType(m_DatenDachzeichung.PVModul, Galnelio.Artikel.PVModul).Pmpp_W)
+                    ' The combination is picked from the roof module's power and the roof area;
                     ' if that index has no entry in kombinationsDetails, the SortedList indexer
                     ' raises KeyNotFoundException and this method stops without a Try around it.
                     Dim index As Integer = ModPVscout.g_projekt.Auslegung.ermittleKombinationsIndex(leistung, m_DatenDachzeichung.Dachflaeche)
-                    ' Maeander and Zeilenweise are read from the control on every run, so a new
-                    ' automatic wiring always follows the options set at that moment.
+                    ' The strings are laid along the modules of this orientation, stepping by the
+                    ' module's length and width.
                     Galnelio.Dachzeichnung.Data.Dachzeichnung.strangVerschaltungSchreibeKombination(kombinationsDetails(index), p_Richtung, m_DatenDachzeichung.PvModule(modulAusrichtung), _
-                        Me.roof_Strangverschaltung.Verschaltungsoptionen.Maeander.Wert, Me.roof_Strangverschaltung.Verschaltungsoptionen.Zeilenweise.Wert)
+                        CSng(m_DatenDachzeichung.PVModul.Laenge_mm), CSng(m_DatenDachzeichung.PVModul.Breite_mm))
                 End If
             Next
 
@@ -206,13 +206,13 @@ Namespace GUI.Auslegung
             ' Spacing is only computed for this mounting system type; for any other, the ByRef
             ' values stay as the caller passed them.
             If TypeOf CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
-                r_AbstandPVModuleHorizontal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandHorizontal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
+                r_AbstandPVModuleHorizontal_mm = CType(CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, PVscout.BaseGestellsystem.Velterex).getAbstandPVModuleHorizontal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
                 ' Only concrete roofs pass the module into the vertical spacing calculation; other
                 ' roof constructions pass Nothing.
                 If Me.roof_Strangverschaltung.DatenZeichnung.Dachkonstruktionsart = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
-                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
+                    r_AbstandPVModuleVertikal_mm = CType(CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, PVscout.BaseGestellsystem.Velterex).getAbstandPVModuleVertikal_mm(p_IstHochkant, CType(p_PVModul, Galnelio.Artikel.PVModul))
                 Else
-                    r_AbstandPVModuleVertikal_mm = CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.BerechneAbstandVertikal_mm(p_IstHochkant, Nothing)
+                    r_AbstandPVModuleVertikal_mm = CType(CType(Me.roof_Strangverschaltung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, PVscout.BaseGestellsystem.Velterex).getAbstandPVModuleVertikal_mm(p_IstHochkant, Nothing)
                 End If
             End If
 
