@@ -82,6 +82,21 @@ Partial Public Class FrmWechselrichter
     ''' <summary>Die Details des gewählten Wechselrichters, die die Maske zeigt.</summary>
     Private m_Details As String = String.Empty
 
+    ''' <summary>
+    ''' Geschrieben nach den Aufrufern (FrmWechselrichter.6.vb): die Liste der Lieferanten-Wechselrichter
+    ''' ist die Kopierliste (lvListeCopy, Spalten aus initListViewCopy); sie wird nach dem Namen sortiert.
+    ''' </summary>
+    Private Sub initListViewMelvaTo()
+        lvListeCopy.Sorting = SortOrder.Ascending
+    End Sub
+
+    ''' <summary>Ein Benutzer ist angemeldet, wenn der angemeldete (Windows-)Benutzer bekannt ist.</summary>
+    Private ReadOnly Property BenutzerLoged As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(Functions.getCurrentBenutzer())
+        End Get
+    End Property
+
     Private Sub zeigeDetails(ByVal p_Details As String)
         m_Details = If(p_Details, String.Empty)
     End Sub
