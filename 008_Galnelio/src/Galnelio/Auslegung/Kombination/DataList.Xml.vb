@@ -1,0 +1,73 @@
+Namespace Galnelio.Auslegung.Kombination
+
+    Partial Public Class DataList
+
+        ' Geschrieben nach den Aufrufern (Projekt.2.vb/Projekt.3.vb: die Projektdatei liest und
+        ' schreibt ihre Kombinationslisten). Gespeichert wird, woraus die Auslegung eine Kombination
+        ' aufbaut: je Verschaltung Wechselrichter und Modul (ihre Artikelnummern, beim Lesen aus den
+        ' Datenbanken geholt), wie oft sie vorkommt, und je Anschlussklemme Module je Strang,
+        ' Stränge und MPP-Tracker. Die Kennwerte (Ertrag, Verhältnisse) rechnet die Auslegung neu.
+
+        Public Sub WriteXml(ByVal p_Writer As System.Xml.XmlWriter)
+            For Each kombination As Data In m_listKombinationen
+                If kombination Is Nothing Then Continue For
+                p_Writer.WriteStartElement("Kombination")
+                Dim verschaltungen As List(Of Verschaltung) = kombination.getVerschaltungen(False)
+                For i As Integer = 0 To verschaltungen.Count - 1
+                    Dim v As Verschaltung = verschaltungen(i)
+                    If v Is Nothing Then Continue For
+                    p_Writer.WriteStartElement("Verschaltung")
+                    p_Writer.WriteElementString("Wechselrichter", If(v.Wechselrichter Is Nothing, String.Empty, v.Wechselrichter.Artikelnummer))
+                    p_Writer.WriteElementString("Modul", If(v.PVModul Is Nothing, String.Empty, v.PVModul.Artikelnummer))
+                    p_Writer.WriteElementString("WieOft", kombination.m_listVerschaltungenWieOft(i).ToString(System.Globalization.CultureInfo.InvariantCulture))
+                    If v.getAnschlussklemmen() IsNot Nothing AndAlso v.getAnschlussklemmen().ArrAnschlussklemmen IsNot Nothing Then
+                        For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In v.getAnschlussklemmen().ArrAnschlussklemmen
+                            p_Writer.WriteStartElement("Klemme")
+                            If klemme IsNot Nothing Then
+                                p_Writer.WriteAttributeString("ModuleProString", klemme.AnzModuleProString.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("Strings", klemme.AnzStrings.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("MPPT", klemme.MPPT.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            End If
+                            p_Writer.WriteEndElement()
+                        Next
+                    End If
+                    p_Writer.WriteEndElement()
+                Next
+                p_Writer.WriteEndElement()
+            Next
+        End Sub
+
+        ''' <summary>Liest die Kombinationen des Elements, auf dem p_Reader steht, bis zu seinem Ende.</summary>
+        Public Sub ReadXML(ByVal p_Reader As System.Xml.XmlReader)
+            m_listKombinationen.Clear()
+            If p_Reader.IsEmptyElement Then
+                p_Reader.Read()
+                Exit Sub
+            End If
+            Dim wurzel As System.Xml.Linq.XElement = System.Xml.Linq.XElement.Load(p_Reader.ReadSubtree())
+            p_Reader.Read()
+            For Each kElement As System.Xml.Linq.XElement In wurzel.Elements("Kombination")
+                Dim kombination As New Data
+                For Each vElement As System.Xml.Linq.XElement In kElement.Elements("Verschaltung")
+                    Dim v As New Verschaltung
+                    Dim wrNummer As String = CStr(vElement.Element("Wechselrichter"))
+                    Dim modulNummer As String = CStr(vElement.Element("Modul"))
+                    If Not String.IsNullOrEmpty(wrNummer) Then v.setWechselrichter(Global.ModPVscout.getWechselrichterAusDB(wrNummer))
+                    If Not String.IsNullOrEmpty(modulNummer) Then v.setModul(Global.ModPVscout.getPVModulAusDB(modulNummer))
+                    Dim klemmen As New Galnelio.Auslegung.Anschlussklemme.DataList
+                    Dim index As Integer = 0
+                    For Each kl As System.Xml.Linq.XElement In vElement.Elements("Klemme")
+                        klemmen.Add(Nothing, index, CInt(Val(CStr(kl.Attribute("ModuleProString")))), CInt(Val(CStr(kl.Attribute("Strings")))),
+                                    CInt(Val(CStr(kl.Attribute("MPPT")))), Nothing, 0.0, 0.0, v.PVModul)
+                        index += 1
+                    Next
+                    v.setAnschlussklemmen(klemmen)
+                    kombination.addVerschaltung(v, CInt(Val(CStr(vElement.Element("WieOft")))))
+                Next
+                m_listKombinationen.Add(kombination)
+            Next
+        End Sub
+
+    End Class
+
+End Namespace
