@@ -5,3 +5,12 @@ Namespace Galnelio.ACAnschlussPlan
         Public Property Netzstand As Integer
     End Class
 End Namespace
+
+Namespace Galnelio.ACAnschlussPlan
+    Partial Public Class ACAnschlussPlan
+        ' Geschrieben nach den Aufrufern (Projekt.7.vb, Stückliste des AC-Plans): die Artikel-IDs des
+        ' Monitorings und des Zählers im Plan; 0, bis die Planung sie setzt.
+        Public Property MonitoringID As Integer
+        Public Property ZählerArtikelId As Integer
+    End Class
+End Namespace

@@ -143,3 +143,21 @@ Namespace Galnelio.Artikel
         End Property
     End Class
 End Namespace
+
+Namespace Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
+    Partial Public Class DachInfo
+        ' Geschrieben nach den Aufrufern (GUI/PVSpeicher/UserPVSpeicherPraesentation.3.vb): Schlüssel
+        ' und Name des Daches, aus denen die Seite den Schlüssel der Wetterdaten bildet.
+        Public ReadOnly Property Dach_Key As Integer
+            Get
+                Return DachID
+            End Get
+        End Property
+
+        Public ReadOnly Property Dach_Name As String
+            Get
+                Return Dachname
+            End Get
+        End Property
+    End Class
+End Namespace
