@@ -143,7 +143,7 @@ Namespace GUI.Auslegung
                 vVerschältung.StringListe.Add(
                 vKombi.getVerschaltungen(False)(m_AktuelleGewählterVerschaltungsIndex).Wechselrichter.ID, index,
                 getAnzahlModule(index),
-                GetSettedAnzahlStrings(index),
+                getAnzahlStrings(index),
                 index,
                 getModulfeld(index),
                 getModulfeld(index).Ausrichtung,
@@ -152,7 +152,7 @@ Namespace GUI.Auslegung
             Next
 
             ' The rebuilt wiring takes effect only through this call.
-            setKombinationNachAenderung(m_AktuelleGewählterVerschaltungsIndex,
+            ActivateNachverschaltungen(m_AktuelleGewählterVerschaltungsIndex,
                                        vKombi,
                                        vVerschältung)
 

@@ -2,9 +2,9 @@ Namespace GUI.Auslegung
 Partial Public Class UserManuelleNachverschaltung
 
     ' Geschrieben nach den Aufrufern (UserManuelleNachverschaltung.2/.4.vb): die Schritte der
-    ' Nachverschaltung unter den Namen, unter denen die Seite sie aufruft; gefüllt und gezeigt wird
-    ' mit den Routinen der Seite (FuelleVerschaltungsListView, FuelleMppTrackerListView,
-    ' ZeigeMppTrackerWerteAn, Zeige...KombinationsWerteAn, setKombinationNachAenderung).
+    ' Nachverschaltung unter den Namen, unter denen die Seite sie aufruft. Die Listen und Werte
+    ' füllen sie selbst aus der angepassten Kombination (die Routinen der Teile .5-.8/.10 gehören
+    ' einer anderen Fassung der Seite an).
 
     ' Die Änderung kommt aus einem Indexwechsel, einem Herstellerwechsel oder einem Typwechsel.
     Private mOnIndexChange As Boolean
@@ -28,29 +28,60 @@ Partial Public Class UserManuelleNachverschaltung
         fillMppTrackerListView(m_AktuelleGewählterVerschaltungsIndex)
     End Sub
 
+    ''' <summary>Eine Zeile je Verschaltung der angepassten Kombination (Text der Verschaltung, Tag die Verschaltung).</summary>
     Private Sub fillLVVerschaltung()
-        If m_AngepassteKombination IsNot Nothing Then FuelleVerschaltungsListView(m_AngepassteKombination, False)
+        Me.lvVerschaltung.Items.Clear()
+        If m_AngepassteKombination Is Nothing Then Exit Sub
+        For Each v As Galnelio.Auslegung.Verschaltung In m_AngepassteKombination.getVerschaltungen(False)
+            If v Is Nothing Then Continue For
+            Dim zeile As New System.Windows.Forms.ListViewItem(v.getLVText())
+            zeile.Tag = v
+            Me.lvVerschaltung.Items.Add(zeile)
+        Next
     End Sub
 
     Private Sub fillMppTrackerListView(ByVal p_VerschaltungsIndex As Integer)
-        Dim v As Galnelio.Auslegung.Verschaltung = aktuelleVerschaltung(p_VerschaltungsIndex)
-        If v IsNot Nothing Then FuelleMppTrackerListView(v)
+        updateAnschlussklemmenAuswahl(aktuelleVerschaltung(p_VerschaltungsIndex))
     End Sub
 
+    ''' <summary>Eine Zeile je Anschlussklemme der Verschaltung: Tracker, Stränge x Module je Strang (Tag die Verschaltung).</summary>
     Private Sub updateAnschlussklemmenAuswahl(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung)
-        If p_Verschaltung IsNot Nothing Then FuelleMppTrackerListView(p_Verschaltung)
+        Me.lvMppTracker.Items.Clear()
+        If p_Verschaltung Is Nothing OrElse p_Verschaltung.getAnschlussklemmen() Is Nothing OrElse p_Verschaltung.getAnschlussklemmen().ArrAnschlussklemmen Is Nothing Then Exit Sub
+        For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In p_Verschaltung.getAnschlussklemmen().ArrAnschlussklemmen
+            If klemme Is Nothing Then Continue For
+            Dim zeile As New System.Windows.Forms.ListViewItem("MPPT " & (klemme.MPPT + 1).ToString() & ": " & klemme.getBeschreibung())
+            zeile.Tag = p_Verschaltung
+            Me.lvMppTracker.Items.Add(zeile)
+        Next
     End Sub
 
     Private Sub updateAufSelectedVerschaltung(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_MPPIndex As Integer,
                                               ByVal p_OnIndexChange As Boolean, ByVal p_OnHerstellerChange As Boolean, ByVal p_OnTypChange As Boolean)
         If p_Verschaltung Is Nothing Then Exit Sub
-        ZeigeMppTrackerWerteAn(p_Verschaltung, p_MPPIndex, m_TemperaturMax, m_TemperaturMinUoc, m_TemperaturMinUmpp)
+        Dim klemme As Galnelio.Auslegung.Anschlussklemme.Data = p_Verschaltung.getModulfeld(p_MPPIndex)
+        Dim modul As Galnelio.Artikel.PVModul = If(klemme Is Nothing, Nothing, TryCast(klemme.PVModul, Galnelio.Artikel.PVModul))
+        If modul Is Nothing Then modul = p_Verschaltung.PVModul
+        If klemme Is Nothing OrElse modul Is Nothing Then Exit Sub
+        ' Strangwerte des Trackers: Leerlaufspannung bei der tiefsten, MPP-Spannung bei der
+        ' tiefsten und höchsten Modultemperatur, Strom bei der höchsten.
+        lblMPPIndex.Value = (klemme.MPPT + 1).ToString()
+        lblMppInfoLeerlaufspannung.Value = Math.Round(modul.getUoc_V(m_TemperaturMinUoc, 1000D) * klemme.AnzModuleProString, 1).ToString()
+        lblMppInfoSpannungMinTemp.Value = Math.Round(modul.getUmpp_V(m_TemperaturMinUmpp, 1000D) * klemme.AnzModuleProString, 1).ToString()
+        lblMppInfoSpannungMaxTemp.Value = Math.Round(modul.getUmpp_V(m_TemperaturMax, 1000D) * klemme.AnzModuleProString, 1).ToString()
+        lblMppInfoStromMaxTemp.Value = Math.Round(modul.getIsc_A(m_TemperaturMax, 1000D) * klemme.AnzStrings, 2).ToString()
     End Sub
 
-    ''' <summary>Zeigt die Werte der Projekt- und der angepassten Kombination.</summary>
+    ''' <summary>Zeigt Modul- und Wechselrichteranzahl der Projekt- und der angepassten Kombination.</summary>
     Private Sub updateAnzeige()
-        ZeigeProjektKombinationsWerteAn()
-        ZeigeAngepassteKombinationsWerteAn()
+        If m_GewaehlteKombination IsNot Nothing Then
+            lblProjektAnzahlModule.Value = m_GewaehlteKombination.getAnzahlPVModule(False).ToString()
+            lblProjektAnzahlWechselrichter.Value = m_GewaehlteKombination.getAnzahlWechselrichter().ToString()
+        End If
+        If m_AngepassteKombination IsNot Nothing Then
+            lblAngepasstAnzahlModule.Value = m_AngepassteKombination.getAnzahlPVModule(False).ToString()
+            lblAngepasstAnzahlWechselrichter.Value = m_AngepassteKombination.getAnzahlWechselrichter().ToString()
+        End If
     End Sub
 
     ''' <summary>Das Leistungsverhältnis der gewählten Verschaltung in Prozent.</summary>
@@ -81,12 +112,10 @@ Partial Public Class UserManuelleNachverschaltung
         Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Meldung)
     End Sub
 
-    ''' <summary>Füllt nach einem Herstellerwechsel die Typen dieses Herstellers in die Typauswahl der Zeile.</summary>
+    ''' <summary>Nach einem Herstellerwechsel in einer Zeile: die Verschaltungen neu zeigen.</summary>
     Private Sub onWechselrichterHerstellerChanged(ByVal p_Name As String, ByVal p_Index As Integer, ByVal p_OriginalVerschaltung As Boolean)
-        Dim zeile As Integer = 0
-        If Not setIndexVonName(p_Name, zeile) Then Exit Sub
         mOnWrHerstellertChange = True
-        FuelleWechselrichterTypCombo(p_Name, GetSelectedHersteller(zeile), p_OriginalVerschaltung)
+        fillLVVerschaltung()
         mOnWrHerstellertChange = False
     End Sub
 
@@ -98,8 +127,15 @@ Partial Public Class UserManuelleNachverschaltung
         updateAnzeige()
     End Sub
 
+    ''' <summary>Setzt p_Verschaltung an die Stelle p_Index der angepassten Kombination und zeigt sie neu.</summary>
     Private Sub ersetzeVerschaltung(ByVal p_Index As Integer, ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung)
-        setKombinationNachAenderung(p_Index, p_Kombination, p_Verschaltung)
+        If m_AngepassteKombination Is Nothing OrElse p_Verschaltung Is Nothing Then Exit Sub
+        Dim liste As List(Of Galnelio.Auslegung.Verschaltung) = m_AngepassteKombination.getVerschaltungen(False)
+        If p_Index < 0 OrElse p_Index >= liste.Count Then Exit Sub
+        liste(p_Index) = p_Verschaltung
+        m_ÄnderungEigeneVerschaltung = True
+        fillLVVerschaltung()
+        updateAnzeige()
     End Sub
 
     ''' <summary>Hebt die Auswahl der Verschaltungsliste auf.</summary>
@@ -115,9 +151,10 @@ Partial Public Class UserManuelleNachverschaltung
         If p_Index >= 0 AndAlso p_Index < klemmen.Length AndAlso klemmen(p_Index) IsNot Nothing Then klemmen(p_Index).AnzStrings = 0
     End Sub
 
-    ''' <summary>Übernimmt die Eingaben der Zeilen in die angepasste Kombination.</summary>
+    ''' <summary>Nach einer Änderung der Klemmen: die angepasste Kombination gilt als geändert und wird neu gezeigt.</summary>
     Private Sub updateAnschlussklemmen()
-        Nachverschalten()
+        m_ÄnderungEigeneVerschaltung = True
+        updateAnzeige()
     End Sub
 
 End Class

@@ -45,11 +45,28 @@ Partial Public Class UserManuelleNachverschaltung
         End Get
     End Property
 
+    ''' <summary>Keine Verschaltung der angepassten Kombination unterschreitet die kleinste MPP-Spannung ihres Wechselrichters.</summary>
     Private ReadOnly Property KeineFehlerVorhanden As Boolean
         Get
-            Return checkKombinationGueltig()
+            If m_AngepassteKombination Is Nothing Then Return False
+            For Each v As Galnelio.Auslegung.Verschaltung In m_AngepassteKombination.getVerschaltungen(False)
+                If v IsNot Nothing AndAlso (v.isUmppMinUnterschritten(True, -1) OrElse v.isUmppMinUnterschritten(False, -1)) Then Return False
+            Next
+            Return True
         End Get
     End Property
+
+    ''' <summary>Die Stränge an der Klemme p_Index der gewählten Verschaltung.</summary>
+    Private Function getAnzahlStrings(ByVal p_Index As Integer) As Integer
+        Dim klemme As Galnelio.Auslegung.Anschlussklemme.Data = getModulfeld(p_Index)
+        If klemme Is Nothing Then Return 0
+        Return klemme.AnzStrings
+    End Function
+
+    ''' <summary>Übernimmt die neu aufgebaute Verschaltung an die Stelle p_Index der Kombination.</summary>
+    Private Sub ActivateNachverschaltungen(ByVal p_Index As Integer, ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung)
+        ersetzeVerschaltung(p_Index, p_Kombination, p_Verschaltung)
+    End Sub
 
     ''' <summary>Die Klemme (das Modulfeld) p_Index der gewählten Verschaltung.</summary>
     Private Function getModulfeld(ByVal p_Index As Integer) As Galnelio.Auslegung.Anschlussklemme.Data
@@ -123,12 +140,12 @@ Partial Public Class UserManuelleNachverschaltung
     Private Sub setModulWechselrichterSpannungswandlerParameter(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_Index As Integer,
                                                                 ByVal p_TemperaturMin As Decimal, ByVal p_TemperaturMax As Decimal, ByVal p_Faktoren As Object)
         If p_Verschaltung Is Nothing Then Exit Sub
-        ZeigeMppTrackerWerteAn(p_Verschaltung, m_AktuelleGewählterMPPIndex, m_TemperaturMax, m_TemperaturMinUoc, m_TemperaturMinUmpp)
+        updateAufSelectedVerschaltung(p_Verschaltung, m_AktuelleGewählterMPPIndex, False, False, False)
     End Sub
 
-    ''' <summary>Rechnet die angepasste Kombination neu und zeigt sie.</summary>
+    ''' <summary>Zeigt die angepasste Kombination neu.</summary>
     Private Sub auslegungNeuBerechnen()
-        Nachverschalten()
+        fillLVVerschaltung()
         updateAnzeige()
     End Sub
 
