@@ -37,6 +37,17 @@ Partial Public Class UserACAnschlussplan
         Me.ListViewAnschlussplan.Refresh()
     End Sub
 
+    ''' <summary>Die Auswahl der Sicherungsart ab dem Wechselrichter; kein Designer legt sie an.</summary>
+    Friend WithEvents comboSicherungArtWR As New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass With {.Name = "comboSicherungArtWR", .Visible = False}
+
+    ''' <summary>Der Anschlussplan, den die Seite rechnet (der des Projekts).</summary>
+    Private ReadOnly Property gui_CurrentCalcProject As Galnelio.ACAnschlussPlan.ACAnschlussPlan
+        Get
+            If ModPVscout.g_projekt Is Nothing Then Return Nothing
+            Return ModPVscout.g_projekt.ACAnschlussplan
+        End Get
+    End Property
+
 End Class
 
     ''' <summary>Ein Kabelquerschnitt der Auswahl (in mm²).</summary>
