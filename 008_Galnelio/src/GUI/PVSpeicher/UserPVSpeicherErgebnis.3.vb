@@ -108,7 +108,7 @@ Namespace GUI.PVSpeicher
 
             ' The image is sized from pbDiagram before the dialog is shown. Each click builds a
             ' new modal form; none is kept.
-            frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)("")
+            frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)
             frmDiagramm.ShowDialog()
 
         End Sub
