@@ -16,6 +16,13 @@ Partial Public Class FrmModulverteiler
         Me.initListViewOverview()
     End Sub
 
+    ''' <summary>Schaltet die Eingabefelder eines eigenen Modulverteilers (die getBenutzerModulverteiler liest) bearbeitbar oder gesperrt.</summary>
+    Private Sub toggleEditierbar(ByVal p_Editierbar As Boolean)
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtpreis, Me.txtUnterkonstruktion, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.CmBxAnschlussType}
+            feld.Enabled = p_Editierbar
+        Next
+    End Sub
+
     Private Sub initDGVVerteiler()
         Me.initListViewImportExport()
     End Sub
