@@ -73,6 +73,25 @@ Partial Public Class UserPVSpeicherFilter
         Return g_projekt.Jahresverbrauch <= 0
     End Function
 
+    ''' <summary>Die Speicherklasse, die die Seite nach einem gespeicherten Filter zeigt (gehaltener Wert).</summary>
+    Public Property Speicherklasse As Object
+
+    Private Sub setzeSpeicherklasse(ByVal p_Speicherklasse As Object, ByVal p_Anzeigen As Boolean)
+        Me.Speicherklasse = p_Speicherklasse
+    End Sub
+
+    ''' <summary>Nach der Prüfung: der Statusmonitor zeigt die Seite grün, wenn der Speicher ausgelegt werden kann, sonst rot.</summary>
+    Private Sub aktualisiereStatus()
+        Me.setStatus(New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DESCPVSPEICHERFILTER, If(Me.btn_AkkuBerechnen.Enabled, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Farbe.NOTOK), Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+    End Sub
+
+    ''' <summary>Nach dem Sprachwechsel der Seite wechseln auch ihre eingebetteten Seitenteile die Sprache.</summary>
+    Private Sub showLanguage(ByVal p_Control As System.Windows.Forms.Control)
+        For Each teil As System.Windows.Forms.Control In p_Control.Controls
+            If TypeOf teil Is Galnelio.UserControl Then DirectCast(teil, Galnelio.UserControl).setLanguage()
+        Next
+    End Sub
+
     ''' <summary>Der Schieber der Speicherleistung (von/bis), unsichtbar angehängt; initSlider färbt ihn für Verwalter.</summary>
     Friend WithEvents slider_PVSpeicherLeistung As New SchieberVonBis With {.Name = "slider_PVSpeicherLeistung", .Visible = False}
 

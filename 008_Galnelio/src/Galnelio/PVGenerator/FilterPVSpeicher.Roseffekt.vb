@@ -17,6 +17,9 @@ Namespace Galnelio.PVGenerator
         Public Property eigenerArtikel As Boolean
         Public Property ArtikelauswahlCheck As Boolean
 
+        ''' <summary>Die Speicherklasse, die der Filter wählt (gehaltener Wert, nichts gewählt bis gesetzt).</summary>
+        Public Property Speicherklasse As Object
+
     End Class
 
 End Namespace
