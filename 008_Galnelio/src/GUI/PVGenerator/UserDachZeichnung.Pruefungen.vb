@@ -116,6 +116,13 @@ Partial Class UserDachZeichnung
         Return p_dz IsNot Nothing AndAlso TypeOf p_dz.Gestellsystem Is Galnelio.Interface.Berechnung.IModulFeld
     End Function
 
+    ''' <summary>Der Verlauf der Arbeitsschritte der Zeichnung: solange IgnoriereAenderungen gesetzt ist, wird kein Schritt gemerkt (beim Umfärben).</summary>
+    Public Class DachzeichnungVerlauf
+        Public Property IgnoriereAenderungen As Boolean
+    End Class
+
+    Friend ReadOnly PDachzeichnungChangingListHistorieAktuell As New DachzeichnungVerlauf
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()

@@ -13,6 +13,18 @@ Partial Public Class UserFilterPVModule
         Me.setztMinimaleUndMaximaleWerte(p_PVModule.ToArray())
     End Sub
 
+    ''' <summary>Das Modul, das die Filteransicht zuletzt gezeigt hat (das erste der gefilterten Module): gehaltener Wert.</summary>
+    Public Property GezeigtesModul As Galnelio.Artikel.PVModul
+
+    Private Sub zeigeModul(ByVal p_Modul As Galnelio.Artikel.PVModul)
+        Me.GezeigtesModul = p_Modul
+    End Sub
+
+    ''' <summary>Vor dem Speichern eines Filters übernimmt die Seite ihre Einstellungen (SaveMe).</summary>
+    Private Sub uebernehmeEinstellungen(ByVal sender As Object, ByVal e As EventArgs)
+        Me.SaveMe()
+    End Sub
+
     ''' <summary>Nach dem Speichern zeigt die Auswahl der gespeicherten Filter den gespeicherten Filter mit an.</summary>
     Private Sub EintragInCbComboGefiltert()
         Me.initComboBoxFilter(Me.get_Filter_name(), True)

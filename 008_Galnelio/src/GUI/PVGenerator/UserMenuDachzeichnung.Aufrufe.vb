@@ -66,6 +66,13 @@ Partial Public Class UserMenuDachzeichnung
         Me.Visible = True
     End Sub
 
+    ''' <summary>Ob das Steuerelement des Status freigegeben ist (deaktiviereAlleMenuItems lässt es an): gehaltener Wert.</summary>
+    Public Property StatusSteuerElementAktiv As Boolean
+
+    Private Sub setzeStatusSteuerElement(ByVal p_Aktiv As Boolean)
+        Me.StatusSteuerElementAktiv = p_Aktiv
+    End Sub
+
     ''' <summary>Der Hinweistext des Menüs (beim Verlassen leer).</summary>
     Public Property HinweisText As String
 
