@@ -97,7 +97,7 @@ Namespace GUI.PVSpeicher
                     neueSeite.Bilderliste.Add(kvp.Value)
                 Next
 
-                ModMain.addToEigeneSeiten(neueSeite)
+                ModPVscout.setDruckdatenAkkuDiagramm(neueSeite)
             End If
 
         End Sub
