@@ -19,7 +19,7 @@ Partial Public Class UserDachZeichnung
         anzahlHaken = 0
 
         For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In Roof1.RoofElemente.RafterPoints
-            If rafter.RafterAmDach Then
+            If rafter.BefestigungspunktGueltig Then
                 anzahlHaken += 1
             End If
         Next
