@@ -123,6 +123,43 @@ Partial Class UserDachZeichnung
 
     Friend ReadOnly PDachzeichnungChangingListHistorieAktuell As New DachzeichnungVerlauf
 
+    ''' <summary>
+    ''' Die Meldungen der Prüfungen der Dachzeichnung: Clear verwirft sie, Browse zeigt sie im Statusmonitor der Ansicht
+    ''' (aus den Aufrufern in UserDachZeichnung.24 geschrieben).
+    ''' </summary>
+    Public Class PruefStatus
+        Public ReadOnly Meldungen As New List(Of Galnelio.Controls.StatusMonitor.Objekt)
+        Private ReadOnly m_Ansicht As System.Windows.Forms.Control
+
+        Public Sub New(ByVal p_Ansicht As System.Windows.Forms.Control)
+            m_Ansicht = p_Ansicht
+        End Sub
+
+        Public Sub Clear()
+            Meldungen.Clear()
+        End Sub
+
+        Public Sub Browse()
+            For Each meldung As Galnelio.Controls.StatusMonitor.Objekt In Meldungen
+                Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(m_Ansicht, meldung)
+            Next
+        End Sub
+    End Class
+
+    Private m_Status As PruefStatus
+
+    Private ReadOnly Property Status As PruefStatus
+        Get
+            If m_Status Is Nothing Then m_Status = New PruefStatus(Me)
+            Return m_Status
+        End Get
+    End Property
+
+    ''' <summary>Nach dem Sprachwechsel werden die Meldungen der Prüfungen neu gezeigt.</summary>
+    Private Sub PluginStatusBrowse(ByVal p_Ansicht As UserDachZeichnung)
+        p_Ansicht.Status.Browse()
+    End Sub
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
