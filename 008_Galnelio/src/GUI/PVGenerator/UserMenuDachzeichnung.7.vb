@@ -65,8 +65,8 @@ Partial Public Class UserMenuDachzeichnung
         ElseIf p_IGestellsystem IsNot Nothing Then
             ' Systems other than Velterex decide for themselves which orientations the roof
             ' construction allows.
-            Me.menuItemModulAddQuer.Enabled = p_IGestellsystem.istQuerMoeglich(p_Dachkonstruktion)
-            Me.menuItemModulAddLaengs.Enabled = p_IGestellsystem.istLaengsMoeglich(p_Dachkonstruktion)
+            Me.menuItemModulAddQuer.Enabled = p_IGestellsystem.QuermontageMoeglich(p_Dachkonstruktion)
+            Me.menuItemModulAddLaengs.Enabled = p_IGestellsystem.HochkantmontageMoeglich(p_Dachkonstruktion)
         Else
             Me.menuItemModulAddQuer.Enabled = False
             Me.menuItemModulAddLaengs.Enabled = False

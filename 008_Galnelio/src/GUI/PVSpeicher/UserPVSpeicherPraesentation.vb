@@ -32,7 +32,7 @@ Partial Public Class UserPVSpeicherPraesentation
     Private m_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
     Private m_ergebnis As Ertragsberechnung.Zeitschritte.Rueckgabe
     Private m_spezErtragHaeufigkeiten As Decimal
-    Private m_Akkuberechnung As Auslegung.Kombination.BerechneAkku
+    Private m_Akkuberechnung As Galnelio.Auslegung.Kombination.BerechneAkku
     Private m_Erzeugunglastgang As Berechnung.Elektrik.ErzeugungslasgangAbschaetzung
 
 End Class
