@@ -33,7 +33,7 @@ Partial Public Class UserPVSpeicherPraesentation
     Private m_ergebnis As Ertragsberechnung.Zeitschritte.Rueckgabe
     Private m_spezErtragHaeufigkeiten As Decimal
     Private m_Akkuberechnung As Galnelio.Auslegung.Kombination.BerechneAkku
-    Private m_Erzeugunglastgang As Berechnung.Elektrik.ErzeugungslasgangAbschaetzung
+    Private m_Erzeugunglastgang As Galnelio.Berechnung.Elektrik.ErzeugungslasgangAbschaetzung
 
 End Class
 End Namespace

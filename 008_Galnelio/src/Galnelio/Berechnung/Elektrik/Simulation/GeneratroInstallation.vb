@@ -4,6 +4,8 @@ Namespace Galnelio.Berechnung.Elektrik.Simulation
     Public Enum GeneratroInstallation
         None = 0
         Netzgekoppelte_Photovoltaikanlage
+        ''' <summary>Auslegung einer Anlage, deren Größe schon feststeht (die Erzeugungsabschätzung des Speichers).</summary>
+        AUSLEGUNG_BEI_BEKANNTER_ANLAGENGROESSE
     End Enum
 
 End Namespace
