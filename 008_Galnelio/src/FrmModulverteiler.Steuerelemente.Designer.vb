@@ -20,6 +20,7 @@
     Friend WithEvents buBearbeiten As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buNew As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buDelete As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents buDeleteNichtEigeneModule As Galnelio.Controls.ButtonLanguage
     Friend WithEvents lvModulverteiler As Galnelio.Controls.ListView
     Friend WithEvents txtHoehe As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtWidth As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -55,6 +56,7 @@
         Me.buBearbeiten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buBearbeiten", .Visible = False}
         Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
         Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
+        Me.buDeleteNichtEigeneModule = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDeleteNichtEigeneModule", .Visible = False}
         Me.lvModulverteiler = New Galnelio.Controls.ListView() With {.Name = "lvModulverteiler", .Visible = False}
         Me.txtHoehe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtHoehe", .Visible = False}
         Me.txtWidth = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtWidth", .Visible = False}
@@ -71,7 +73,7 @@
         Me.LstVwOverview = New Galnelio.Controls.ListView() With {.Name = "LstVwOverview", .Visible = False}
         Me.dgvArtikel = New System.Windows.Forms.DataGridView() With {.Name = "dgvArtikel", .Visible = False}
         Me.toolTextLabel = New Galnelio.Controls.LabelLanguage() With {.Name = "toolTextLabel", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.lab_ModulName_extern, Me.lab_ModulNameBezeichnung_extern, Me.lab_ModulBezeichnung_extern, Me.tbTKStrom, Me.tbTKSpannung, Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.CmBxAnschlussType, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNeu, Me.buBearbeiten, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtUnterkonstruktion, Me.txtpreis, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.LstVwImportExport, Me.LstVwCopy, Me.LstVwOverview, Me.dgvArtikel, Me.toolTextLabel}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.lab_ModulName_extern, Me.lab_ModulNameBezeichnung_extern, Me.lab_ModulBezeichnung_extern, Me.tbTKStrom, Me.tbTKSpannung, Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.CmBxAnschlussType, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNeu, Me.buBearbeiten, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtUnterkonstruktion, Me.txtpreis, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.LstVwImportExport, Me.LstVwCopy, Me.LstVwOverview, Me.dgvArtikel, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
             Me.Controls.Add(ctrl)
         Next
     End Sub
