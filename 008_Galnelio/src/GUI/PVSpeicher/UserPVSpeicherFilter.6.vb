@@ -30,7 +30,7 @@ Partial Public Class UserPVSpeicherFilter
         If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
 
         Dim lastprofilDaten As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data = Nothing
-        lastprofilDaten = LadeLastprofil(True)
+        lastprofilDaten = ModPVscout.getAktuellenLastgang(True)
 
         ' sicherheitshalber nach Änderungen evtl. abbrechen
         If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
