@@ -4,9 +4,9 @@
 ''' </summary>
 Friend Module CtlSprache
 
-    Public ReadOnly SprachDatei As New Sprachdatei
+    Public ReadOnly SprachDatei As New Uebersetzer
 
-    Public Class Sprachdatei
+    Public Class Uebersetzer
         Public Sub Translate(ByVal p_Control As System.Windows.Forms.Control)
             For Each teil As System.Windows.Forms.Control In p_Control.Controls
                 If TypeOf teil Is Galnelio.UserControl Then DirectCast(teil, Galnelio.UserControl).setLanguage()
