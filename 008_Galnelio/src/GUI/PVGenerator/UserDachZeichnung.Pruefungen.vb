@@ -160,6 +160,14 @@ Partial Class UserDachZeichnung
         p_Ansicht.Status.Browse()
     End Sub
 
+    ''' <summary>Das Farbschema, mit dem die Zeichnung gefärbt ist (faerbeUndStelleDachEin setzt es); die Zeichnung wird danach neu gezeichnet.</summary>
+    Public Property Farbschema As Object
+
+    Private Sub setImageBoxImageSourceAndUpdate(ByVal p_Farbschema As Object)
+        Me.Farbschema = p_Farbschema
+        Me.Roof1.Refresh()
+    End Sub
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
