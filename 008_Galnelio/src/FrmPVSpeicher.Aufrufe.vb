@@ -17,6 +17,18 @@ Partial Public Class FrmPVSpeicher
         Return System.Environment.UserName
     End Function
 
+    ''' <summary>Die Länderfreigabe des gezeigten Speichers steht im Feld der Länderfreigabe.</summary>
+    Private Sub aktualisiereFreigabe()
+        Me.txtLaenderFreigabe.Text = If(Me.m_Freigabe Is Nothing, String.Empty, Me.m_Freigabe.ToString())
+    End Sub
+
+    ''' <summary>Schaltet die Eingabefelder eines Speichers bearbeitbar oder gesperrt (vor dem Kopieren aus: gesperrt).</summary>
+    Private Sub setEditModus(ByVal p_Bearbeitbar As Boolean)
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen}
+            feld.Enabled = p_Bearbeitbar
+        Next
+    End Sub
+
     ''' <summary>Ein Speicher ohne ID ist neu und bekommt beim Speichern eine (buSave_Click).</summary>
     Private Function istNeuerPVSpeicher(ByVal p_PVSpeicher As Galnelio.Artikel.PvSpeicher) As Boolean
         Return p_PVSpeicher.ID = Guid.Empty
