@@ -452,5 +452,8 @@ LBL_EXIT:
             End Get
         End Property
 
+        ' Aus den Aufrufern (DatenDachzeichnung.WriteXml): der Generator, den das System dem Dach zurückgibt; gehalten wie gesetzt.
+        Public Property Generator As Object
+
     End Class
 End Namespace

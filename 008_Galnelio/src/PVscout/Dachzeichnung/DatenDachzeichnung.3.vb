@@ -125,8 +125,8 @@ Namespace PVscout.Dachzeichnung
                     ' The test is strictly greater, so a cable exactly at the limit does not
                     ' count. With a limit of 33 m, cables of 20 m and 40 m in area 1 and 35 m in
                     ' area 2 give 2.
-                    If aktKabel.Laenge_m > Me.MeterAnschlusskabelNotwendigFuerStrangverschaltung Then
-                        d.Add(aktKabel.RefAnlBereichNummer, CInt(aktKabel.Laenge_m))
+                    If aktKabel.laengeKabel_cm / 100 > Me.MeterAnschlusskabelNotwendigFuerStrangverschaltung Then
+                        d.Add(aktKabel.RefAnlBereichNummer, CInt(aktKabel.laengeKabel_cm / 100))
                     End If
                 Next
 
