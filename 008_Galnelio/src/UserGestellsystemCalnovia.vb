@@ -368,7 +368,7 @@ Partial Class UserGestellsystemCalnovia
             End If
 
             If TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100 OrElse TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100Plus Then
-                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid100).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
+                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid100).Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
                     Me.rb_AluGrid100_15Grad.Checked = True
                 Else
                     Me.rb_AluGrid100_SonstigerWinkel.Checked = True
