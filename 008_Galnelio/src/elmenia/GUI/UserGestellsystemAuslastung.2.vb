@@ -131,7 +131,7 @@ Partial Public Class UserGestellsystemAuslastung
             Me.chkSchraube.Enabled = True
             If Me.cbSchraube.Items.Count > 0 Then
                 For i_Reihe_Haken = 0 To Me.cbSchraube.Items.Count - 1
-                    If CType(Me.cbSchraube.Items(i_Reihe_Haken), Artikel.Artikel).Equals(myElmenia.Holzschraube) Then
+                    If Object.Equals(Me.cbSchraube.Items(i_Reihe_Haken), myElmenia.Holzschraube) Then
                         Me.cbSchraube.SelectedIndex = i_Reihe_Haken
                         Exit For
                     End If
