@@ -108,7 +108,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
       If ModulWerte Is Nothing Then
         PVModul.BreiteOhneRahmen_mm = CDec(dModulBreite)
         PVModul.LaengeOhneRahmen_mm = CDec(dModulLaenge)
-      ElseIf ModulWerte.Artikelnummer.IndexOf("10128") <> -1 Then
+      ElseIf ModulWerte.Artikel_Nr.IndexOf("10128") <> -1 Then
         Artikelnummer = "10128"
       End If
 

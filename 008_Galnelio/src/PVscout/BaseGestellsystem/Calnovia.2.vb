@@ -353,6 +353,9 @@ Namespace PVscout.BaseGestellsystem
         Public Property Ueberstand As Decimal
         Public Property Halteschraube As Global.Calnovia.Artikel.Artikel
         Public Property Gestelltyp As String
+        ' Aus den Aufrufern (Preiskalkulation): die verlegten Schienen der ersten und zweiten Lage, gehalten wie gesetzt.
+        Public Property Schiene1 As Global.Calnovia.Artikel.Schiene
+        Public Property Schiene2 As Global.Calnovia.Artikel.Schiene
 
         ' Aus den Aufrufern: die Neigung des Systems ist sein Anstellwinkel.
         Public Property Neigung_grad As Integer

@@ -407,6 +407,8 @@ Partial Public Class Obrotor
     Public Property Eckabstand As Double
     Public Property Reihenanzahl As Integer
     Public Property IsE_Modul_Montage As Boolean
+    ' Aus den Aufrufern (Dachzeichnung): die höchste zulässige Auflast; 0, bis die Daten sie setzen.
+    Public Property MaxAuflast As Double
 #End Region
 
 #Region "Von den Aufrufern abgeleitet (Serialisierung, Reihenteilung)"

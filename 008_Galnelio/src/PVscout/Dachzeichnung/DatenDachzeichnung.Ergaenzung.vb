@@ -896,6 +896,12 @@ Namespace PVscout.Dachzeichnung
         ' Aus den Aufrufern (Erzeugen des Calnovia-Systems beim Lesen): Basisfußschienenlänge und Modulklemmenbreite in mm; 0, bis die Daten sie setzen.
         Public Property BasisfuesschieneLaenge_mm As Decimal
         Public Property ModulklemmenBreite_mm As Decimal
+        ' Aus den Aufrufern (Strangverschaltung): ob das Dach verschaltet ist; LoescheStrangverschaltung nimmt die Verschaltung zurück.
+        Public Property IstVerschaltet As Boolean
+
+        Public Sub LoescheStrangverschaltung()
+            Me.IstVerschaltet = False
+        End Sub
 #End Region
 
         ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).

@@ -1514,5 +1514,8 @@ Partial Public Class Velterex
 
 #End Region ' Hilfsfunktionen
 
+    ' Aus den Aufrufern (Dachzeichnung): ob die Module quer montiert werden, gehalten wie gesetzt.
+    Public Property IstQuerMontage As Boolean
+
 End Class
 End Namespace

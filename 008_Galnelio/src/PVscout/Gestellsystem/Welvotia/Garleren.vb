@@ -1259,5 +1259,8 @@ Namespace PVscout.Gestellsystem.Welvotia
             ' This system never places modules itself.
             Return False
         End Function
+        ' Aus den Aufrufern (Dachzeichnung): die Oberflächenveredelung des Systems, gehalten wie gesetzt.
+        Public Property Oberflaechenveredelung As Global.Welvotia.Typ.GarlerenOberflaeche
+
     End Class
 End Namespace
