@@ -168,8 +168,8 @@ Partial Class UserGestellsystem
 
         ' The order matters: index 0 is No and index 1 is Yes, so No is the default.
         Me.comboKlemmBautenschutz.Items.Clear()
-        Me.comboKlemmBautenschutz.Items.Add(GlobalizationHelper.getStringTranslation(Translation.NO))
-        Me.comboKlemmBautenschutz.Items.Add(GlobalizationHelper.getStringTranslation(Translation.YES))
+        Me.comboKlemmBautenschutz.Items.Add(Galnelio.Sprache.Sprache.getText("NO"))
+        Me.comboKlemmBautenschutz.Items.Add(Galnelio.Sprache.Sprache.getText("YES"))
 
         If Me.comboKlemmBautenschutz.Items.Count > 0 Then
 
