@@ -45,4 +45,89 @@ Partial Module ModDatenbankGarleRen
         Public Property Modulbild As System.Drawing.Image
     End Class
 
+    ' Written from its callers (the database paths of ModDatenbankGarleRen.5): the program runs as the
+    ' planning program itself (PVscout mode), not in a test workspace nor as the Garleren edition.
+    Private ReadOnly Property IsTestModus As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Private ReadOnly Property IsGarlerenModus As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Private ReadOnly Property IsPVscoutModus As Boolean
+        Get
+            Return True
+        End Get
+    End Property
+
+    ' Written from its callers: the base folders the database files lie under, each ending with the
+    ' directory separator: the program's install folder, and the user's local folder as workspace.
+    Private Function getPfadGalnelio() As String
+        Return ModPfadangaben.getPfadInstallDir() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    Private Function getPfadGarleren() As String
+        Return ModPfadangaben.getPfadInstallDir() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    Private Function getPfadWorkspace() As String
+        Return ModPfadangaben.getPfadLokalerBenutzerordner() & IO.Path.DirectorySeparatorChar
+    End Function
+
+    ' Written from its callers (reloadDatenbanken): the lists are read between opening and closing the
+    ' database; the lists are read from their files, so this only marks the connection as open.
+    Private m_DatenbankVerbindungOffen As Boolean
+
+    Private Sub oeffneDatenbankVerbindung()
+        m_DatenbankVerbindungOffen = True
+    End Sub
+
+    Private Sub schliesseDatenbankVerbindung()
+        m_DatenbankVerbindungOffen = False
+    End Sub
+
+    ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia, FrmWechselrichter.4): the text of a text number in the set
+    ' language, as the program's language module gives it.
+    Public Class localisation
+        Public Shared ReadOnly lokalisierer As New TextQuelle
+
+        ' Written from its callers (FrmWechselrichter.4): the text of a text number, as lokalisierer.Text.
+        Public Shared Function get_I18NString(ByVal p_TextNr As Integer) As String
+            Return lokalisierer.Text(p_TextNr)
+        End Function
+
+        Public Class TextQuelle
+            Public Function Text(ByVal p_TextNr As Integer) As String
+                Return PVscout.Sprache.Sprache.getText(p_TextNr)
+            End Function
+        End Class
+    End Class
+
+    ' Written from its callers: an error of the database lookup goes to the trace log (as addFehlerLog).
+    Private Class Helfer
+        Public Class Logging
+            Public Shared Sub writeError(ByVal p_Text As String)
+                Trace.TraceError(p_Text)
+            End Sub
+        End Class
+    End Class
+
+    ' Written from its callers: the Garleren name a built flashing is named with, as text without
+    ' surrounding blanks.
+    Private Function getGarleRenNameNormiert(ByVal p_Garleren As Object) As String
+        If p_Garleren Is Nothing Then Return String.Empty
+        Return p_Garleren.ToString().Trim()
+    End Function
+
+    ' Written from its callers (getDatabaseProfileWelvotia, whose profile type is an Integer): the profile
+    ' types by name; no number is given anywhere, so the purlin holds the enum's first value.
+    Private Enum Profiltyp
+        Pfette
+    End Enum
+
 End Module

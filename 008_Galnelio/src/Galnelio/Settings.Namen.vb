@@ -270,5 +270,45 @@ Namespace Galnelio
             End Get
         End Property
 
-    End Class
+            ' Written from its callers (UserProjektdaten.vb): the default lightning protection of new
+        ' project data (Nothing: none given) and whether the project's own values are shown over it
+        ' (on, since no setting screen switches it).
+        Public Class Blitzschutzeinstellung
+            Public Property Blitzschutz As Boolean
+            Public Property BlitzschutzTyp2 As Boolean
+        End Class
+        Public Property Blitzschutzvorgabe As Blitzschutzeinstellung
+        Public Property BlitzschutzAusProjekt As Boolean = True
+
+        ' Written from their callers (ModPVscout.44/.52/.57, modrest13): the expert design switches
+        ' (off until set), the default file name of the exported bill of materials (its own name) and
+        ' the default credit interest rate in percent (no value in the code: 0 until set).
+        Public Property isExperteAuslegung As Boolean
+        Public Property isExperteAuslegung_SolarEdgeMaxAnzahlPhasenUnterschiedlich As Boolean
+        Public ReadOnly Property DateinameStueckliste As String
+            Get
+                Return "DateinameStueckliste"
+            End Get
+        End Property
+        Public Property KreditZinssatz As Decimal
+        Public Function getKreditZinssatz() As Decimal
+            Return KreditZinssatz
+        End Function
+
+        ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.vb, ausl13): whether the
+        ' certificate column is shown; off until set.
+        Public Property CertificatePO As Boolean
+
+        ' Written from its callers (GUI/Auslegung/UserFilterWechselrichter.10.vb, ausl13): the general
+        ' settings; the program runs as the full version only as the licence says.
+        Public Class Allgemein
+            Public ReadOnly Property RunningOnFullVersion As Boolean
+                Get
+                    Return Global.ModMelvaToLizenz.isVollVersion()
+                End Get
+            End Property
+        End Class
+        Public ReadOnly Property EinstellungenAllgemein As New Allgemein
+
+End Class
 End Namespace

@@ -22,6 +22,23 @@ Namespace Galnelio.Kontakt
         Private m_Logo As Bitmap
         Private m_Beschreibung As String
         Private m_LandISO As String
+        ' Written from its callers (FrmKundendaten.3.vb schreibeWerte): the customer's IBAN and BIC, read as fields.
+        Friend m_Iban As String
+        Friend m_Bic As String
+
+        ' Written from its callers (GUI/Auslegung/UserAuslegung.2.vb, ausl13): the customer's type; empty until set.
+        Public Property Typ As String = String.Empty
+        Public Function getTyp() As String
+            Return Typ
+        End Function
+
+        ' Written from its callers (Projekt.3.vb WriteXml): the customer's address block as the
+        ' project file stores it: name line, street, postcode and place, one per line.
+        Public ReadOnly Property ProjektkundeAdressBlock_Format_Serialize As String
+            Get
+                Return String.Join(vbCrLf, New String() {Trim(VorName & " " & Name), Strasse, Trim(Postleitzahl & " " & Ort)})
+            End Get
+        End Property
 
 #Region "XML Serialisation"
 
