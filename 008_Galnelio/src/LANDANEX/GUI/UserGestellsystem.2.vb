@@ -181,5 +181,31 @@ Partial Public Class UserGestellsystem
         Next
     End Sub
 
+    ' Aus den Aufrufern: bietet die LANDANEX-Systeme an, die zu Dachart und Eindeckung passen.
+    Private Sub GestellsystemtypenLaden(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung)
+        Me.cmbGestellsystemtyp.Items.Clear()
+        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.LANDANEX, p_Dachart, p_Dacheindeckung)
+            Me.cmbGestellsystemtyp.Items.Add(typ)
+        Next
+    End Sub
+
+    ' Aus den Aufrufern: bietet die Befestigungsmittel für Eindeckung und System an.
+    Private Sub HakenLaden(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Gestellsystemtyp As PVscout.Gestellsystem.Gestellsystemtyp)
+        Me.cmbHaken.Items.Clear()
+        For Each h As LANDANEX.Artikel.Haken In Me.getBFMsFuerDacheindeckung(p_Dacheindeckung, p_Gestellsystemtyp)
+            Me.cmbHaken.Items.Add(h)
+        Next
+    End Sub
+
+    ' Aus den Aufrufern: kurze Schienen werden nur mit gewählter Schiene angeboten.
+    Private Sub OptionenAktualisieren()
+        Me.cbKurzeSchienenVerwenden.Enabled = Me.cmbSchiene.SelectedItem IsNot Nothing
+    End Sub
+
+    ' Aus den Aufrufern: die Dachzeichnung, für die der Bildschirm das System erstellt, ist das aktuelle Dach.
+    Private Function erstelleDachzeichnungVonGUI() As Object
+        Return getAktuellesDach()
+    End Function
+
 End Class
 End Namespace
