@@ -88,7 +88,7 @@ Partial Public Class UserGestellsystemIXRATEC
         Dim modulNeigung_Grad As Double
         ' A missing rail type or span table returns 0 without loading the site's snow and wind
         ' loads.
-        If p_schienenTyp Is Nothing OrElse p_schienenTyp.Spannweitentabelle Is Nothing Then
+        If p_schienenTyp Is Nothing OrElse p_schienenTyp.StatikWerteTabelle Is Nothing Then
             Return 0
         End If
         lasten = Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(g_projekt, datenDachzeichnung)
@@ -98,10 +98,10 @@ Partial Public Class UserGestellsystemIXRATEC
         windlast_kN_pro_m2 = lasten.Item1
         ' Dachhöhe und Modulneigung holen
         dachhoehe_m = datenDachzeichnung.getDachhoehe_m
-        modulNeigung_Grad = datenDachzeichnung.Register.getNeigungAktiv_Grad
+        modulNeigung_Grad = datenDachzeichnung.getModulNeigung_grad(False)
         ' The table value is divided by 100 before it is returned, so 1200 mm from the table gives
         ' 12.
-        Return p_schienenTyp.Spannweitentabelle.getSpannweite_mm(dachhoehe_m, modulNeigung_Grad, schneelast_kN_pro_m2, windlast_kN_pro_m2) / 100
+        Return p_schienenTyp.StatikWerteTabelle.getTabellenwert(modulNeigung_Grad, dachhoehe_m, windlast_kN_pro_m2, schneelast_kN_pro_m2) / 100
     End Function
 
     Private Sub comboModulKlemmen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -282,6 +282,13 @@ Namespace IXRATEC.Typ
             Return Not Klemmsystem.Equals(p_objA, p_objB)
         End Operator
         '--------------------------------------------------------------------------
+        ' Aus den Aufrufern (Bildschirm IXRATEC): die Artikelnummer der Klemme; leer, bis die Daten sie setzen.
+        Public Property ArtikelNummer As String = String.Empty
+
+        Public Function getArtikelNummer() As String
+            Return Me.ArtikelNummer
+        End Function
+
     End Class
 
 End Namespace

@@ -176,5 +176,14 @@ Partial Public Class Kraftbeiwerte
 
 #End Region
 
+    ''' <summary>
+    ''' Aus den Aufrufern geschrieben: die Süd-Kraftbeiwerte-Tabelle, die die Klasse hält. Ihre Werte stehen
+    ''' nirgends; ohne gesetzte Tabelle ist die Liste leer, und getKraftbeiwertSued liefert Nothing.
+    ''' </summary>
+    Public Function getKraftbeiwerteTritonSued() As List(Of Kraftbeiwerte)
+        If m_KraftbeiwerteTritonSued Is Nothing Then Return New List(Of Kraftbeiwerte)
+        Return m_KraftbeiwerteTritonSued
+    End Function
+
 End Class
 End Namespace
