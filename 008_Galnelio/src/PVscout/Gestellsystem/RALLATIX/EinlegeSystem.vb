@@ -762,5 +762,15 @@ Public Class EinlegeSystem
 
 #End Region
 
+    ''' <summary>
+    ''' Aus den Aufrufern (RallaTix.erzeugeIGestellsystem), wie beim zweilagigen System: mit Einlege- und
+    ''' Grundträgerschienentyp.
+    ''' </summary>
+    Public Sub New(ByVal p_Befestigungsmittel As Global.RALLATIX.Artikel.Haken, ByVal p_Modul As Galnelio.Artikel.PVModul, ByVal p_Winddruck_kN_pro_m2 As Decimal, ByVal p_SchneelastAmBoden_kN_pro_m2 As Decimal, ByVal p_Dachneigung_Grad As Decimal, ByVal p_EloxierteKlemmenVerwenden As Boolean, ByVal p_EinlegeSchienenTyp As Global.RALLATIX.Typ.Schienentyp, ByVal p_GrundTraegerschienentyp As Global.RALLATIX.Typ.Schienentyp, ByVal p_HammerkopfSchraubeZwischenBFMundSchiene As Boolean)
+        Me.New(p_Befestigungsmittel, p_Modul, p_Winddruck_kN_pro_m2, p_SchneelastAmBoden_kN_pro_m2, p_Dachneigung_Grad, p_EloxierteKlemmenVerwenden, p_HammerkopfSchraubeZwischenBFMundSchiene)
+        Me.EinlegeSchienenTyp = p_EinlegeSchienenTyp
+        Me.GrundTraegerschienentyp = p_GrundTraegerschienentyp
+    End Sub
+
 End Class
 End Namespace
