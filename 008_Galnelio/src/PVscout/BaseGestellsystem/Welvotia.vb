@@ -448,5 +448,39 @@ Public Class Welvotia
         Public Property VerblechungSeitlich As Boolean
         Public Property Befestigungsart As String = ""
 
+        ' Aus den Aufrufern (Bildschirm GarleRen): übernimmt die Eingaben des Bildschirms in das System; Modul,
+        ' Lasten, Neigung und Artikelnummer werden gehalten, die übrigen Werte gehen in die Eigenschaften gleichen Inhalts.
+        Public Property Modul As Galnelio.Artikel.PVModul
+        Public Property Schneelast As Decimal
+        Public Property Windlast As Decimal
+        Public Property Dachneigung As Decimal
+        Public Property Artikelnummer As String
+
+        Public Sub setzeParameter(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Schneelast As Decimal, ByVal p_Windlast As Decimal, ByVal p_Dachneigung As Decimal,
+                                  ByVal p_Verblechung As Boolean, ByVal p_Traufschuerze As Global.Welvotia.Typ.Traufschuerze, ByVal p_Ziegelhoehe_mm As Integer,
+                                  ByVal p_Zuschnitt As Global.Welvotia.Typ.TraufSchuerzeZuschnitt, ByVal p_AnzahlRand As Integer, ByVal p_AnzahlNormal As Integer,
+                                  ByVal p_AnzahlEck As Integer, ByVal p_ManuelleAnzahlModulbuegel As Boolean, ByVal p_Oberflaeche As Global.Welvotia.Typ.GarlerenOberflaeche,
+                                  ByVal p_GlasDicke As Global.Welvotia.Typ.Glasdicke, ByVal p_TraufschuerzeDoppelt As Boolean, ByVal p_ModulLaenge_mm As Double,
+                                  ByVal p_ModulBreite_mm As Double, ByVal p_Artikelnummer As String)
+            Me.Modul = p_PVModul
+            Me.Schneelast = p_Schneelast
+            Me.Windlast = p_Windlast
+            Me.Dachneigung = p_Dachneigung
+            Me.Verblechung = p_Verblechung
+            Me.Traufschuerze = p_Traufschuerze
+            Me.Ziegelhoehe_mm = p_Ziegelhoehe_mm
+            Me.Zuschnitt = p_Zuschnitt
+            Me.AnzahlRand = p_AnzahlRand
+            Me.AnzahlNormal = p_AnzahlNormal
+            Me.AnzahlEck = p_AnzahlEck
+            Me.ManuelleanzahlModulbuegel = p_ManuelleAnzahlModulbuegel
+            Me.GarlerenOberflaeche = p_Oberflaeche
+            Me.GlasDicke = p_GlasDicke
+            Me.TraufschuerzeDoppelt = p_TraufschuerzeDoppelt
+            Me.LaengeModulOhneRahmen_mm = p_ModulLaenge_mm
+            Me.BreiteModulOhneRahmen_mm = p_ModulBreite_mm
+            Me.Artikelnummer = p_Artikelnummer
+        End Sub
+
 End Class
 End Namespace
