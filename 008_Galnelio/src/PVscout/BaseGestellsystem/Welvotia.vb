@@ -381,7 +381,7 @@ Public Class Welvotia
 
     Public Overrides ReadOnly Property GestellsystemName() As String
         Get
-            Return Message.Text(30132).Text
+            Return Galnelio.Controls.StatusMonitor.Message.Text(30132).Text
         End Get
     End Property
 
