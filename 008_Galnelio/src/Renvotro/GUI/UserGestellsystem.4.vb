@@ -230,7 +230,7 @@ Partial Public Class UserGestellsystem
         Dim schneeLast As Decimal = schneeLastBoden.Item1
         Dim scheeLast_Tag As Double = msTag.SchneeLast
         Dim Spannweite_Tag As Double = CDbl(msTag.Modulgröße.Kurzseite)
-        Dim hoehe_Tag As Double = CDbl(msTag.Höhe)
+        Dim hoehe_Tag As Double = CDbl(msTag.Hoehe_mm)
         Dim wertespeicher As Double = 0
         ' The drawing's own snow load and the module's short side are passed next to the computed
         ' loads. The raw span is divided by 100, so 250 becomes 2.5.
