@@ -455,5 +455,17 @@ LBL_EXIT:
         ' Aus den Aufrufern (DatenDachzeichnung.WriteXml): der Generator, den das System dem Dach zurückgibt; gehalten wie gesetzt.
         Public Property Generator As Object
 
+        ' Aus den Aufrufern (Verschattung der Dachzeichnung): Breite und Länge der Fläche, die eine Modulreihe
+        ' verschattet, in m: die wirksame Modulbreite und der Schatten der Gesamthöhe beim Sonneneinfallswinkel.
+        Public Function getSchattenParameterBreite(ByVal p_Hochkant As Boolean) As Double
+            If Me.IGestellsystem Is Nothing Then Return 0
+            Return Me.IGestellsystem.ModulAbmessungEffektiv_m(p_Hochkant).Width
+        End Function
+
+        Public Function getSchattenParameterLaenge(ByVal p_Hochkant As Boolean) As Double
+            If Me.IGestellsystem Is Nothing OrElse Me.SonnenEinfallwinkel_grad <= 0 Then Return 0
+            Return Me.IGestellsystem.GesamtHoehe_mm / 1000 / Math.Tan(Me.SonnenEinfallwinkel_grad * Math.PI / 180)
+        End Function
+
     End Class
 End Namespace

@@ -138,8 +138,8 @@ Namespace PVscout.Dachzeichnung
                 ' constructor set.
                 ModMsgBox.MsgBox("DatenDachzeichnung:New:p_PvModul Is Nothing: PVModulDatenbank.Count: " & getPVModulDatabase().Count, MsgBoxStyle.Information, "", 0UI, 0US, 0)
             Else
-                ' PVModul is set from CloneIPVModulZeichnung, not to the passed module itself.
-                MyBase.PVModul = p_PvModul.CloneIPVModulZeichnung
+                ' PVModul is set from a clone, not to the passed module itself.
+                MyBase.PVModul = CType(p_PvModul.Clone(), Galnelio.Artikel.PVModul)
             End If
 
             Me.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkel_grad
