@@ -93,7 +93,7 @@ Partial Class UserGestellsystemCalnovia
 				' Only trapezoidal sheet is offered, and the selection below picks it.
 				cmbEindeckung.Items.Add(Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH)
 			Else
-				cmbEindeckung.Items.AddRange(PVscout.Gestellsystem.tabDacheindeckung)
+				cmbEindeckung.Items.AddRange(Calnovia.Typ.Befestigungsmittel.getDacheindeckung())
 			End If
 		End With
 

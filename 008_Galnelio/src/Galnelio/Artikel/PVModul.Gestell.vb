@@ -6,6 +6,13 @@ Namespace Galnelio.Artikel
         Public Property BreiteOhneRahmen_mm As Decimal
         Public Property LaengeOhneRahmen_mm As Decimal
 
+        ''' <summary>Das Modul, mit dem ein Gestellsystem ohne gewähltes Modul angelegt wird: ein Modul mit den Grundwerten.</summary>
+        Public Shared ReadOnly Property StandardModul As PVModul
+            Get
+                Return New PVModul()
+            End Get
+        End Property
+
         ''' <summary>Ob das Modul hochkant montiert wird (SingleFix); gehalten wie gesetzt.</summary>
         Public Property istHochkantMontage As Boolean
 
