@@ -203,6 +203,10 @@ Namespace Velterex.Typ
         ''' display text of every instance.
         ''' </summary>
         Public Shared funcGetText As New delegateGetText(AddressOf Sprache.getText)
+        ' Aus den Aufrufern (Konstruktor für die Serialisierung): die Grundwerte setzt der Konstruktor gleich danach selbst.
+        Private Sub FixupBuild()
+        End Sub
+
     End Class
 
 End Namespace
