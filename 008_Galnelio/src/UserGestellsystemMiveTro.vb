@@ -251,7 +251,7 @@ Partial Public Class UserGestellsystemMiveTro
             ' Only non-null wood screws that are in the assortment are offered. No screw is
             ' preselected, so SelectedItem can stay Nothing.
             If l_Schraube Is Nothing Then Continue For
-            If Not l_Schraube.IstAuSortiment Then Continue For
+            If Not l_Schraube.ArtikelIstVerfuegbar Then Continue For
             If l_Schraube.Schraubentyp <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
             Me.cbSchrauben.Items.Add(l_Schraube)
         Next
@@ -263,7 +263,7 @@ Partial Public Class UserGestellsystemMiveTro
 
     Private Sub initBautenschutz()
         Me.cbBautenschutz.Items.Clear()
-        For Each l_Bautenschutz As MiveTro.Typ.Bautenschutz In CType(PVscout.Gestellsystem.BautenschutzManager.getBautenschutz(), MiveTro.Typ.Bautenschutz())
+        For Each l_Bautenschutz As MiveTro.Typ.Bautenschutz In MiveTro.Typ.Bautenschutz.getBautenschutze()
             Me.cbBautenschutz.Items.Add(l_Bautenschutz)
         Next
         If Me.cbBautenschutz.Items.Count <= 0 Then Return
