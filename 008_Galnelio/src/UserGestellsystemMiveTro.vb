@@ -292,5 +292,27 @@ Partial Public Class UserGestellsystemMiveTro
     End Sub
 
 #End Region 'Methods
+    ''' <summary>
+    ''' Aus den Aufrufern (IUserGestellsystemTyp) geschrieben: füllt die Auswahllisten des Bildschirms für das
+    ''' aktuelle Dach mit den vorhandenen init-Routinen und wählt den Typ des übergebenen Systems.
+    ''' </summary>
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim dachkonstruktion As Galnelio.Typ.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+        If daten IsNot Nothing AndAlso daten.Dachkonstruktion IsNot Nothing Then dachkonstruktion = CType(daten.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion)
+
+        Me.initGestellsystemAnzahlSchienenLagen(Me.Parent.Dachart, p_VorGewaehlteDacheineckung, dachkonstruktion)
+        If p_Gestellsystem IsNot Nothing Then
+            Dim typ As PVscout.Gestellsystem.Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(p_Gestellsystem)
+            If typ IsNot Nothing AndAlso Me.cbGestellsystem.Items.Contains(typ) Then Me.cbGestellsystem.SelectedItem = typ
+        End If
+        If Me.cbGestellsystem.SelectedIndex < 0 AndAlso Me.cbGestellsystem.Items.Count > 0 Then Me.cbGestellsystem.SelectedIndex = 0
+
+        Me.initDachhaken(p_VorGewaehlteDacheineckung, dachkonstruktion, TryCast(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+        Me.initSchrauben()
+        Me.initBautenschutz()
+        Me.initGestellbelegung()
+    End Sub
+
 End Class
 #End Region 'Partial Class UserGestellsystemMiveTro
