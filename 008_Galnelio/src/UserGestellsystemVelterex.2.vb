@@ -240,4 +240,18 @@ Partial Public Class UserGestellsystemVelterex
     Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
     End Sub
 
+    ''' <summary>
+    ''' Aus den Aufrufern (IUserGestellsystemTyp) geschrieben: schreibt den Standort des übergebenen
+    ''' Velterex-Systems in den Bildschirm; andere Systeme lassen ihn unverändert.
+    ''' </summary>
+    Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+        Dim gestell As WelroNo.BaseGestellsystem.Velterex = TryCast(p_Gestellsystem, WelroNo.BaseGestellsystem.Velterex)
+        If gestell IsNot Nothing Then Me.StandortAufGUISchreiben(gestell)
+    End Sub
+
+    ' Aus den Aufrufern: das System hält die gewählte Belegung so, wie der Bildschirm sie liefert.
+    Private Function konvertiereBelegung(ByVal p_Belegung As Galnelio.Typ.Belegung) As Object
+        Return p_Belegung
+    End Function
+
 End Class
