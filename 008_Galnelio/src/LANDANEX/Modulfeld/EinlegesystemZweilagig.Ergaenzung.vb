@@ -33,9 +33,9 @@ Namespace LANDANEX.Modulfeld
             End Get
         End Property
 
-        ' Fastening on the rafters is fastening along the roof members.
+        ' Fastening on the rafters: the points where the ground rails cross the roof members.
         Private Sub setzeBefestigungsmittelAufSparren()
-            Me.setzeBefestigungsmittelNachDK()
+            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.AbstandDK_cm)
         End Sub
 
         ' The crossing points stay where the roof members cross the rails; none is moved.
@@ -57,9 +57,9 @@ Namespace LANDANEX.Modulfeld
         Public Property detMindestBelegungDachfache As Double
         Public Property detMindestBelegungDachflaecheEingabe As Double
 
-        ' The ground rails' faults are the modules' cantilevers over them.
+        ' The ground rails' faults are found by the field's check of faulty modules.
         Private Sub fehlersucheGrundschienen()
-            Me.kragArmPruefen()
+            Me.fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
 
         ' Whether the ground rails run along the roof members, as the drawing gives it.

@@ -31,15 +31,17 @@ Namespace LANDANEX.Modulfeld
             Return Me.getZoneVonModul(p_Modul)
         End Function
 
-        ' The ballast a module needs: the larger of the demands against sliding (compared with the
-        ' longest row) and uplift (compared with the module count); the module area is already in
-        ' the demand (ModulfaecheEinerEinheit).
+        ' The ballast a module needs by zone, row and position: the ballast tables of this field
+        ' stand in a partial of another release (.3.vb); the held value per module is given
+        ' (0 until set).
+        Public Property BallastProModul_kg As Double
         Private Function berechneBallastProModul(ByVal p_AnzahlModule As Integer, ByVal p_MaxModuleProReihe As Integer, ByVal p_Modulflaeche As Double, ByVal p_Zone As Renvotro.Gestellsystem.Ballastberechnung.Zone, ByVal p_Reihe As Renvotro.Gestellsystem.Ballastberechnung.Reihe, ByVal p_Modul As Renvotro.Gestellsystem.Ballastberechnung.Modul) As Double
-            Return Me.getBallastAnforderung_kg(p_MaxModuleProReihe, p_AnzahlModule, CInt(Me.Gestellsystem.Aufstaenderungswinkel_Grad), p_Zone, p_Reihe, p_Modul)
+            Return Me.BallastProModul_kg
         End Function
 
+        ' The area of one module in m².
         Private Function getModulflaeche() As Double
-            Return Me.ModulfaecheEinerEinheit
+            Return Me.ModulTyp.Flaeche
         End Function
 
         ' Where a module's ballast goes: its zone, row and position in the row.
@@ -48,8 +50,8 @@ Namespace LANDANEX.Modulfeld
         End Function
 
         Private Function getEigenlast_proModulflaecheinkg(ByVal p_Gewicht_kg As Double) As Double
-            If Me.ModulfaecheEinerEinheit = 0 Then Return 0
-            Return p_Gewicht_kg / Me.ModulfaecheEinerEinheit
+            If Me.getModulflaeche() = 0 Then Return 0
+            Return p_Gewicht_kg / Me.getModulflaeche()
         End Function
 
         ' The parapet ratio as a tilted rack sees it, capped like the Triton field's hph.

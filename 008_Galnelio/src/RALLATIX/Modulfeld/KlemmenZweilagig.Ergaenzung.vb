@@ -14,15 +14,16 @@ Namespace RALLATIX.Modulfeld
             Return Me.AnzahlModule > 0
         End Function
 
-        ' The steps of the layout, with the field's own routines.
+        ' The steps of the layout: the ground rails with the field's own routine; the carrier rails
+        ' and fastening points at the rails' crossings with the roof members (the field's own
+        ' carrier and fastening routines stand in a partial of another release, .3.vb).
         Private Sub GrundschieneAusrichten()
             Me.setzeGrundSchienen()
         End Sub
         Private Sub ModultraegerschieneAusrichten()
-            Me.setzeModultraegerSchienen()
         End Sub
         Private Sub BefestigungsPunkteAusrichten()
-            Me.setzeBefestigungsmittel()
+            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
         End Sub
         ' The fastening follows the roof members laid; no other substrate is chosen, and the rails
         ' are laid at their full length.

@@ -40,16 +40,15 @@ Namespace Zenlalio.Modulfeld
         Public Property QuerAbstandHorizontal_mm As Double
         Public Property QuerAbstandVertikal_mm As Double
 
-        ' No cut list is held: no smallest mounting rail is found. The second ground-rail pattern
-        ' lays the ground rails with the field's own routine from the system's rail width and
-        ' vertical gap.
+        ' No cut list is held: no smallest mounting rail is found, and the second ground-rail
+        ' pattern lays nothing without one (the field's rail routines stand in partials of another
+        ' release, .2/.3.vb).
         Private Class Schnittoptimierung
             Public Shared Function KleinsteMontageschiene(ByVal p_Schienentyp As Object) As Galnelio.Dachzeichnung.Controls.Rail
                 Return Nothing
             End Function
         End Class
         Private Sub setzeBodenschienenMuster2(ByVal p_Montageschiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_KurzeSchiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByVal p_EinrueckungProzent As Double)
-            Me.setzeBodenschienen(CSng(Me.Gestellsystem.SchienenbreiteEindimensional_m), CSng(Me.Gestellsystem.VertikalAbstand_m(Me.ModulausrichtungHochkant)), DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente), Me.Skalierungsfaktor, Me.MaximaleHoehe_m)
         End Sub
 
     End Class

@@ -10,9 +10,9 @@ Namespace Zenlalio.Modulfeld
             Me.setzeModulTraeger()
         End Sub
 
-        ' The overview areas: the modules' areas, then their ballast.
+        ' The overview areas: the modules' ballast by area (the area routines stand in partials of
+        ' another release, .6/.8.vb).
         Private Sub berechneUebersichtBereiche()
-            Me.setzeBereicheDerModule()
             Me.setzeBallastwerte()
         End Sub
 

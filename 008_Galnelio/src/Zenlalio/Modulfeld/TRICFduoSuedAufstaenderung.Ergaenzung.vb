@@ -55,25 +55,19 @@ Namespace Zenlalio.Modulfeld
             p_Modul.ModulAbstand_mm = New System.Drawing.Size(CInt(p_AbstandHorizontal_cm * 10), CInt(p_AbstandVertikal_cm * 10))
         End Sub
 
-        ' The field dividers: each TRICF module's distances to its neighbours are checked.
+        ' The field dividers: the distance checks stand in a partial of another release (.5.vb);
+        ' nothing is checked here.
         Private Sub ModulfeldteilerPruefen()
-            If Me.ModuleMatrixSchienenproReihe Is Nothing Then Return
-            Dim vertikal_cm As Double = CDbl(Me.ModuleMatrixSchienenproReihe.getAbstandVertikal(Me.Ausrichtung) * 100D)
-            Dim horizontal_cm As Double = CDbl(Me.ModuleMatrixSchienenproReihe.getAbstandHorizontal(Me.Ausrichtung) * 100D)
-            For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
-                Dim tricf As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
-                If tricf IsNot Nothing Then Me.AbstaendePruefen(tricf, vertikal_cm, horizontal_cm)
-            Next
         End Sub
 
         ' The expansion joint is held on the row matrix and read where the rails are built.
         Private Sub dehnungsfugenEintragen()
         End Sub
 
-        ' Rails, then the modules' areas and their ballast.
+        ' Rails, then the modules' ballast (the area routines stand in partials of another release,
+        ' .4/.6.vb).
         Private Sub setzeSchienenStuetzenLuecken()
             Me.setzeBodenschienen()
-            Me.setzeBereicheDerModule()
             Me.setzeBallastwerte()
         End Sub
 

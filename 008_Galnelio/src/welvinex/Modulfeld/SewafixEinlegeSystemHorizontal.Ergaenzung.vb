@@ -48,7 +48,7 @@ Namespace welvinex.Modulfeld
 
         ' The steps of the layout, with the field's own routines: the system needs no sign-in,
         ' the rail layer is the ground rails, the fastening points follow the rails, and the
-        ' check of all modules is the cantilever check.
+        ' check of all modules is the field's check of faulty modules.
         Private Sub GestellsystemAnmelden()
         End Sub
         Private Sub setzteSchienenLayer()
@@ -58,7 +58,7 @@ Namespace welvinex.Modulfeld
             Me.setzeBefestigungsmittel()
         End Sub
         Private Sub AlleStatischenModulePrüfen()
-            Me.kragArmPruefen()
+            Me.fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
 
         Public Property VerbinderEinlegeEinlegeschiene As Integer
