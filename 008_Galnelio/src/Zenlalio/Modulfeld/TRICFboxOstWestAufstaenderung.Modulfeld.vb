@@ -41,15 +41,14 @@ Namespace Zenlalio.Modulfeld
         Public Property QuerAbstandVertikal_mm As Double
 
         ' No cut list is held: no smallest mounting rail is found, and the second ground-rail
-        ' pattern lays nothing without one.
+        ' pattern lays nothing without one (the field's rail routines stand in partials of another
+        ' release, .2/.3.vb).
         Private Class Schnittoptimierung
             Public Shared Function KleinsteMontageschiene(ByVal p_Schienentyp As Object) As Galnelio.Dachzeichnung.Controls.Rail
                 Return Nothing
             End Function
         End Class
         Private Sub setzeBodenschienenMuster2(ByVal p_Montageschiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_KurzeSchiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByVal p_EinrueckungProzent As Double)
-            If p_Montageschiene Is Nothing OrElse p_KurzeSchiene Is Nothing Then Return
-            Me.setzeModulschienen()
         End Sub
 
     End Class
