@@ -330,4 +330,54 @@ Partial Public Module ModPVscout
 
 #End Region
 
+
+#Region "Fehler und Hauptdialog (aus den Aufrufern geschrieben)"
+
+    ' Written from its callers: an error of the program is written to the program's log.
+    Private Sub handleException(ByVal p_Fehler As PVError)
+        Galnelio.Log.Log.Add(p_Fehler.Code & ": " & If(p_Fehler.Ausnahme Is Nothing, String.Empty, p_Fehler.Ausnahme.Message))
+    End Sub
+
+    ' Written from its callers (starteERPExport): the main dialog the export talks to is the main
+    ' window; it has no online-export button, so that switch is off.
+    Public Class Hauptdialog
+        Public Class Hauptfenster
+            Public ReadOnly Property isChecked_btnOnlineExport As Boolean
+                Get
+                    Return False
+                End Get
+            End Property
+        End Class
+        Public ReadOnly Property m_frmMain As New Hauptfenster
+        Public Sub SetInfoMessage(ByVal p_Text As String)
+            If g_dlgMain IsNot Nothing Then g_dlgMain.setzeStatusText(p_Text)
+        End Sub
+        Public Function MessageBox(ByVal p_Text As String, ByVal p_Titel As String, ByVal p_Buttons As MessageBoxButtons) As DialogResult
+            Return System.Windows.Forms.MessageBox.Show(g_dlgMain, p_Text, p_Titel, p_Buttons)
+        End Function
+    End Class
+    Private g_MainDialog As New Hauptdialog
+
+#End Region
+
 End Module
+
+' Written from its callers (ModPVscout.12.vb): an error of the program with its code (a key
+' holding its own name) and the exception behind it.
+Public Class PVError
+    Public Const SCH_ERROR_WEBAPI_NOT_FOUND As String = "SCH_ERROR_WEBAPI_NOT_FOUND"
+    Public ReadOnly Property Code As String
+    Public ReadOnly Property Ausnahme As Exception
+    Public Sub New(ByVal p_Code As String, ByVal p_Ausnahme As Exception)
+        Code = p_Code
+        Ausnahme = p_Ausnahme
+    End Sub
+End Class
+
+Namespace Galnelio.ERP
+    ' Written from its callers (ModPVscout.12.vb): the additional order values handed to and taken
+    ' from the ERP order data; empty until an order sets them.
+    Public NotInheritable Class ERPAdditionals
+        Public Shared Property Additionals As New Dictionary(Of String, String)
+    End Class
+End Namespace
