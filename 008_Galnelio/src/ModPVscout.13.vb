@@ -154,7 +154,7 @@ Partial Module ModPVscout
             If x_artikel.ArtNr <> String.Empty Then
                 ' Unlike exportArtikelInCSV, the article number is written unchanged and the
                 ' supplier number takes the place of the price.
-                x_sw.WriteLine(x_artikel.ArtNr & ";" & x_artikel.getBeschreibung1() & ";" & x_artikel.LiefernantenNummer)
+                x_sw.WriteLine(x_artikel.ArtNr & ";" & x_artikel.getBeschreibung1() & ";" & x_artikel.BestellNummer)
             End If
         Next
 
