@@ -12,4 +12,14 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
+    ''' <summary>Nach einer Änderung der Zeichnung werden ihre Elemente neu gezeichnet (aus dem Aufrufer in 008 geschrieben).</summary>
+    Public Sub ProjektelementeNachVeraenderungAnpassen(ByVal p_a As Boolean, ByVal p_b As Boolean)
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Nach dem Legen des Gestells werden die Bügel verworfen (aus dem Aufrufer in 008 geschrieben).</summary>
+    Public Sub setzeBuegelSchienenToNothing()
+        If Me.ListeBuegel IsNot Nothing Then Me.ListeBuegel.Clear()
+    End Sub
+
 End Class

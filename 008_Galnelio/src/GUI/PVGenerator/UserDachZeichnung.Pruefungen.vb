@@ -168,6 +168,39 @@ Partial Class UserDachZeichnung
         Me.Roof1.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Die Zeichenfläche der Ansicht (die RoofElemente des Dachs, wie ModPVscout.GetZeichenflaeche sie nimmt) mit den Arbeiten,
+    ''' die die Störobjekte und das Platzieren aufrufen (aus den Aufrufern in UserDachzeichnung.7 geschrieben): die Störobjekte
+    ''' werden neu gezeichnet, das Palettieren füllt die Dachfläche mit Modulen der gewählten Lage und des gewählten Abstands.
+    ''' </summary>
+    Public Class ZeichenflaecheZugang
+        Private ReadOnly m_Elemente As Galnelio.Dachzeichnung.RoofElemente
+
+        Public Sub New(ByVal p_Elemente As Galnelio.Dachzeichnung.RoofElemente)
+            m_Elemente = p_Elemente
+        End Sub
+
+        Public ReadOnly Property RField As ZeichenflaecheZugang
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Sub UpdateSktopStoerObjekt(ByVal p_Daten As Object, ByVal p_a As Boolean, ByVal p_b As Boolean, ByVal p_c As Boolean)
+            m_Elemente.Invalidate()
+        End Sub
+
+        Public Sub DachFlaecheEineckigePalettierung(ByVal p_X_cm As Single, ByVal p_Y_cm As Single, ByVal p_Reihen As Integer, ByVal p_Spalten As Integer, ByVal p_IstHochkant As Boolean, ByVal p_ModulVertikalAbstand_mm As Single, ByVal p_d As Boolean)
+            m_Elemente.AddModulVoll(p_IstHochkant, Nothing, p_ModulVertikalAbstand_mm)
+        End Sub
+    End Class
+
+    Private ReadOnly Property Zeichenflaeche As ZeichenflaecheZugang
+        Get
+            Return New ZeichenflaecheZugang(Me.Roof1.RoofElemente)
+        End Get
+    End Property
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
