@@ -17,6 +17,14 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Legt ab einem Punkt ein Modulfeld der Reihen und Anzahl (aus den Aufrufern in 008 UserModulfeld geschrieben): die Fläche
+    ''' wird mit Modulen der gewählten Lage und des gewählten Abstands gefüllt (AddModulVoll).
+    ''' </summary>
+    Public Sub AddModulfeldAnzahlAbPunkt(ByVal p_Reihen As Integer, ByVal p_Anzahl As Integer, ByVal p_X_cm As Single, ByVal p_Y_cm As Single, ByVal p_IstHochkant As Boolean, ByVal p_Modulabstand_mm As Single, ByVal p_a As Boolean)
+        Me.AddModulVoll(p_IstHochkant, Nothing, p_Modulabstand_mm)
+    End Sub
+
     ''' <summary>Nach dem Legen des Gestells werden die Bügel verworfen (aus dem Aufrufer in 008 geschrieben).</summary>
     Public Sub setzeBuegelSchienenToNothing()
         If Me.ListeBuegel IsNot Nothing Then Me.ListeBuegel.Clear()
