@@ -201,6 +201,18 @@ Partial Class UserDachZeichnung
         End Get
     End Property
 
+    ''' <summary>Die Liste der Störobjekte wird neu gemeldet: wer sie zeigt, bekommt ihre Anzahl (eventDachobjektAnzahlChanged).</summary>
+    Private Sub reloadListeDachobjekte()
+        Dim anzahl As Integer = 0
+        If Me.Roof1.RoofElemente.ListeStoerObjekte IsNot Nothing Then anzahl = Me.Roof1.RoofElemente.ListeStoerObjekte.Count
+        RaiseEvent eventDachobjektAnzahlChanged(anzahl)
+    End Sub
+
+    ''' <summary>Beim Verlassen der Ansicht werden die Meldungen der Prüfungen verworfen.</summary>
+    Private Sub resetMarkersGenerator()
+        Me.Status.Clear()
+    End Sub
+
     ''' <summary>Vor dem Platzieren von Modulen wird die Zeichnung neu gezeichnet.</summary>
     Private Sub UpdateAll()
         Me.Roof1.Refresh()
