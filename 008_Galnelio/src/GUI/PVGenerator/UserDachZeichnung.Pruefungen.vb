@@ -208,6 +208,11 @@ Partial Class UserDachZeichnung
         RaiseEvent eventDachobjektAnzahlChanged(anzahl)
     End Sub
 
+    ''' <summary>Nach einer Änderung der Modulanzahl werden die Meldungen der Prüfungen neu gezeigt.</summary>
+    Private Sub SuchePrüfungenDieEinenORSETZEndenStatusHaben()
+        Me.Status.Browse()
+    End Sub
+
     ''' <summary>Beim Verlassen der Ansicht werden die Meldungen der Prüfungen verworfen.</summary>
     Private Sub resetMarkersGenerator()
         Me.Status.Clear()
