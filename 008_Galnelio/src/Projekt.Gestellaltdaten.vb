@@ -16,6 +16,17 @@ Namespace PVscout.Dachzeichnung
             End Set
         End Property
 
+        ' The module's length and width in mm as the rack takes it in a field of that size: the module's own.
+        Public Function getModulLength(ByVal p_Groesse As System.Drawing.Size, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Decimal
+            If p_PVModul Is Nothing Then Return p_Groesse.Width
+            Return p_PVModul.Laenge_mm
+        End Function
+
+        Public Function getModulWidth(ByVal p_Groesse As System.Drawing.Size, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Decimal
+            If p_PVModul Is Nothing Then Return p_Groesse.Height
+            Return p_PVModul.Breite_mm
+        End Function
+
     End Class
 
     Partial Public Class DatenDachzeichnung

@@ -53,6 +53,24 @@ Public Class PVGeneratorTest
                 Return ""
             End Get
         End Property
+        Public Function getName() As String Implements Galnelio.Interface.Zeichnung.IPVModul.getName
+            Return ""
+        End Function
+        Public ReadOnly Property leistung As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.leistung, Galnelio.Interface.Zeichnung.IPVModul.Peak
+            Get
+                Return 0
+            End Get
+        End Property
+        Public ReadOnly Property Length As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.Length
+            Get
+                Return m_Laenge_mm
+            End Get
+        End Property
+        Public ReadOnly Property Width As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.Width
+            Get
+                Return m_Breite_mm
+            End Get
+        End Property
         Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements System.Xml.Serialization.IXmlSerializable.GetSchema
             Return Nothing
         End Function

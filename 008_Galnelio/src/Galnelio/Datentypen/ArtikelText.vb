@@ -141,6 +141,15 @@ Namespace Galnelio.Datentypen
                    p_objA.Beschreibung_pl_PL = p_objB.Beschreibung_pl_PL
         End Function
 
+        ' Written from its callers (ModPVscout.36 compares module designations with =): equal texts as Equals says.
+        Public Shared Operator =(ByVal p_objA As ArtikelText, ByVal p_objB As ArtikelText) As Boolean
+            Return ArtikelText.Equals(p_objA, p_objB)
+        End Operator
+
+        Public Shared Operator <>(ByVal p_objA As ArtikelText, ByVal p_objB As ArtikelText) As Boolean
+            Return Not ArtikelText.Equals(p_objA, p_objB)
+        End Operator
+
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             Return ArtikelText.Equals(Me, TryCast(obj, ArtikelText))
         End Function

@@ -12,6 +12,12 @@ Namespace Galnelio.Interface.Zeichnung
         ''' <summary>Hersteller und Typbezeichnung des Moduls.</summary>
         ReadOnly Property Hersteller As String
         ReadOnly Property Typ As String
+        ''' <summary>Name, Nennleistung (W) und Abmessungen (mm, Laenge/Breite) des Moduls, wie die Projektdatei und der Modulvergleich sie lesen.</summary>
+        Function getName() As String
+        ReadOnly Property leistung As Decimal
+        ReadOnly Property Peak As Decimal
+        ReadOnly Property Length As Decimal
+        ReadOnly Property Width As Decimal
     End Interface
 
 End Namespace
