@@ -237,6 +237,20 @@ Public Class Dachart
         End If
     End Function
 
+    ' Written from its caller (ModPVscout.10, the sun's angle on the rack): the tilt in degrees that the roof type is used with, held; 0 (no angle) until set.
+    Public Property Neigungsgrad As Integer
+
+    Public Function getNeigungsgrad() As Integer
+        Return Me.Neigungsgrad
+    End Function
+
+    ' Written from its caller (ModPVscout.10): the rack's own roof type whose tilt takes precedence, held; Nothing when the modules lie on the roof.
+    Public Property Gestell As Dachart
+
+    Public Function getGestell() As Dachart
+        Return Me.Gestell
+    End Function
+
 End Class
 
 End Namespace

@@ -122,6 +122,29 @@ Namespace Galnelio.Artikel
             End If
         End Sub
 
+
+        ' Written from its callers (ModPVscout.29/.31, Projekt.9): the switch's article subcategory, the article number of the article it belongs to and whether it is the reduced inverter variant, held as the data sets them.
+        Public Property Artikelunterkategorie As Galnelio.Typ.Artikelunterkategorieart = Galnelio.Typ.Artikelunterkategorieart.DC_FREISCHALTER
+        Public Property ArtikelnummerUebergeordnet As String = String.Empty
+        Public Property WR_Reduziert As Boolean
+
+        Public Function ArtikelUnterkategorieGleich(ByVal p_Kategorie As Galnelio.Typ.Artikelunterkategorieart) As Boolean
+            Return Me.Artikelunterkategorie = p_Kategorie
+        End Function
+
+        ''' <summary>Die Variante des Freischalters, die in die Stückliste geht (Projekt.9): dieser Artikel.</summary>
+        Public ReadOnly Property Variante As FreischalterVariante
+            Get
+                Return New FreischalterVariante(Me)
+            End Get
+        End Property
+
+        Public Class FreischalterVariante
+            Public Sub New(ByVal p_Artikel As Freischalter)
+                Me.Artikel = p_Artikel
+            End Sub
+            Public ReadOnly Property Artikel As Freischalter
+        End Class
     End Class
 
 End Namespace

@@ -226,5 +226,21 @@ Namespace Galnelio.PVGenerator
             Return Nothing
 
         End Function
+
+        ' Written from its caller (ModPVscout.28 merges the database's inverter filters into the user's list): each name's order number, held.
+        Private m_Reihenfolge As New Dictionary(Of String, Integer)
+
+        ''' <summary>Die Ordnungsnummer des Filters p_Name: die gehaltene, sonst seine Stelle in getNamen (ab 1).</summary>
+        Public Function getReihenfolgeNr(ByVal p_Name As String) As Integer
+            If m_Reihenfolge.ContainsKey(p_Name) Then Return m_Reihenfolge(p_Name)
+            Return getNamen().IndexOf(p_Name) + 1
+        End Function
+
+        ''' <summary>Nimmt den Namen p_Name mit der Ordnungsnummer p_ReihenfolgeNr in die Liste auf (ohne eigenen Filter, bis setFilter ihn setzt).</summary>
+        Public Sub add(ByVal p_Name As String, ByVal p_ReihenfolgeNr As Integer)
+            If m_DicFilterWechselrichter Is Nothing Then m_DicFilterWechselrichter = New Dictionary(Of String, FilterWechselrichter)
+            If Not m_DicFilterWechselrichter.ContainsKey(p_Name) Then m_DicFilterWechselrichter.Add(p_Name, Nothing)
+            m_Reihenfolge(p_Name) = p_ReihenfolgeNr
+        End Sub
     End Class
 End Namespace
