@@ -17,6 +17,9 @@ Namespace Galnelio.Artikel
         ' Written from its callers (ModPVscout.36 hands it to the Calnovia clamp systems): the module frame's height in mm, 0 until the data sets it.
         Public Property Rahmenhoehe As Decimal
 
+        ' Written from its caller (ModPVscout.14, the article export's column Zusatzgarantie): whether the module carries an additional guarantee, held; False until the data sets it.
+        Public Property Zusatzgarantie As Boolean
+
     End Class
 
 End Namespace

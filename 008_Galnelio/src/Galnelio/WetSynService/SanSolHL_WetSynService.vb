@@ -13,6 +13,20 @@ Namespace Galnelio.WetSynService
     Public Class Rohdaten
         Implements WetterdatenSynthese.Interface.IRohdaten
 
+        ' Written from its caller (ModPVscout.34): the cloud distribution, held; the coordinates are Breitengrad and Laengengrad.
+        Public Property Wolkenverteilung As Double() Implements WetterdatenSynthese.Interface.IRohdaten.Wolkenverteilung
+
+        Public Property Standortkoordinaten As Double() Implements WetterdatenSynthese.Interface.IRohdaten.Standortkoordinaten
+            Get
+                Return New Double() {Breitengrad, Laengengrad}
+            End Get
+            Set(ByVal value As Double())
+                If value Is Nothing OrElse value.Length < 2 Then Return
+                Breitengrad = value(0)
+                Laengengrad = value(1)
+            End Set
+        End Property
+
 
         ''' <summary>
         ''' Both coordinates are stored exactly as given, with no range check on either.
@@ -90,6 +104,11 @@ Namespace Galnelio.WetSynService
     ''' </summary>
     Public Class ZeitschritteParameter
         Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter
+
+        ' Written from its caller (ModPVscout.34): density of the support points, first year and number of years of the synthesis, held.
+        Public Property Stuetzstellendichte As Integer Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.Stuetzstellendichte
+        Public Property Startjahr As String Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.Startjahr
+        Public Property AnzahlJahre As Integer Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.AnzahlJahre
 
 
         ''' <summary>

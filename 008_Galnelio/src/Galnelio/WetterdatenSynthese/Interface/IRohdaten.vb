@@ -10,6 +10,9 @@ Namespace Galnelio.WetterdatenSynthese.Interface
         Property Laengengrad As Double
         Property Einstrahlungsdaten As Double()
         Property Temperaturwerte As Double()
+        ''' <summary>Die Wolkenverteilung des Standorts und seine Koordinaten (Breitengrad, Längengrad), wie ModPVscout.34 sie aus den Rohdaten übergibt.</summary>
+        Property Wolkenverteilung As Double()
+        Property Standortkoordinaten As Double()
 
     End Interface
 

@@ -15,6 +15,10 @@ Namespace Galnelio.WetterdatenSynthese.Interface.Zeitschritte
         Property Zeitzone As Double
         Property Zufallszahleninitialisierung As Integer
         Property TruebungFourier As Galnelio.WetterdatenSynthese.Data.FourierKoeffizienten
+        ''' <summary>Stützstellendichte, Startjahr und Anzahl der Jahre der Synthese, wie ModPVscout.34 sie setzt.</summary>
+        Property Stuetzstellendichte As Integer
+        Property Startjahr As String
+        Property AnzahlJahre As Integer
 
     End Interface
 
