@@ -135,8 +135,8 @@ Partial Public Module ModPVscout
                             hochkantNichtErlaubt = True
                         End If
                     Else
-                        querNichtErlaubt = Not .selectedDachelement.Gestell.istQuerformatZulaessig(.selectedDachelement.Dachart)
-                        hochkantNichtErlaubt = Not .selectedDachelement.Gestell.istHochformatZulaessig(.selectedDachelement.Dachart)
+                        querNichtErlaubt = Not .selectedDachelement.Gestell.QuermontageMoeglich(.selectedDachelement.DachKonstruktion)
+                        hochkantNichtErlaubt = Not .selectedDachelement.Gestell.HochkantmontageMoeglich(.selectedDachelement.DachKonstruktion)
                     End If
 
                     quermontierteModulvorhanden = Quermontierte_Module_Vorhanden(CType(.Dachelement, Galnelio.Dachzeichnung.RoofElemente).ListePVModule)

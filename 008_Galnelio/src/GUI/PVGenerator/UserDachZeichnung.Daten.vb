@@ -4,10 +4,16 @@ Partial Class UserDachZeichnung
     ''' <summary>
     ''' Die Daten der Dachzeichnung dieser Ansicht als Daten des Programms (Nothing, solange das Dach andere hat).
     ''' </summary>
-    Public ReadOnly Property DatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
+    Public Property DatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung
         Get
             Return TryCast(Me.Roof1.Data, PVscout.Dachzeichnung.DatenDachzeichnung)
         End Get
+        Set(value As PVscout.Dachzeichnung.DatenDachzeichnung)
+            ' Set when a project is opened (ModPVscout.19): the drawing shows the project's roof.
+            If value Is Nothing Then Return
+            Me.Roof1.setDaten(value)
+            Me.Roof1.AktualisiereDach(value)
+        End Set
     End Property
 
     ''' <summary>

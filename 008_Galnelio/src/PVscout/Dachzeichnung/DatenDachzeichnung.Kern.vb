@@ -1,0 +1,38 @@
+Namespace PVscout.Dachzeichnung
+
+    ' Written from their callers (ModPVScout.35 copies the chosen roof drawing into the project; ModPVscout.36 sets up the façade rack again).
+    Partial Public Class DatenDachzeichnung
+
+        ''' <summary>
+        ''' Eine Kopie der Dachzeichnung unter der Bezeichnung p_Bezeichnung: über ihre eigene
+        ''' XML-Form geschrieben und in eine neue Dachzeichnung gelesen. Die beiden Schalter ändern
+        ''' an der Kopie nichts (written from its caller: ModPVScout.35 passes False, True).
+        ''' </summary>
+        Public Function Kopie(ByVal p_Bezeichnung As String, ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean) As DatenDachzeichnung
+            Dim l_Text As New System.Text.StringBuilder
+            Using l_Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(l_Text)
+                l_Writer.WriteStartElement("DatenDachzeichnung")
+                Me.WriteXml(l_Writer)
+                l_Writer.WriteEndElement()
+            End Using
+            Dim l_Kopie As New DatenDachzeichnung
+            Using l_Reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(l_Text.ToString()))
+                l_Reader.MoveToContent()
+                l_Kopie.ReadXml(l_Reader)
+            End Using
+            l_Kopie.Bezeichnung = p_Bezeichnung
+            Return l_Kopie
+        End Function
+
+        ''' <summary>Setzt die Dachart der Zeichnung und ihres Grundgestells (p_BaseGestell wird das Grundgestell der Zeichnung).</summary>
+        Public Sub initialisiereGestell(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_BaseGestell As Global.PVscout.Dachzeichnung.BaseGestellsystem)
+            Me.Dachart = p_Dachart
+            If p_BaseGestell IsNot Nothing Then
+                p_BaseGestell.Dachart = p_Dachart
+                Me.BaseGestellsystem = p_BaseGestell
+            End If
+        End Sub
+
+    End Class
+
+End Namespace
