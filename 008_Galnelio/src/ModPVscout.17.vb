@@ -61,10 +61,10 @@ Partial Public Module ModPVscout
         .Main_Fenster.lblBezeichnung.Text = sender.Bezeichnung
         ' Drawing positions are in mm and are converted to cm relative to the roof origin. With
         ' Origin_cm.X = 50 and position.X = 3000 mm, the field shows 250.
-        .Main_Fenster.PVobjektposition_x.value = (sender.position.X / 10 - CType(p_RoofElemente, RoofElemente).Origin_cm.X).ToString("")
+        .Main_Fenster.PVobjektposition_x.value = (CSng(sender.position.X) / 10 - CType(p_RoofElemente, RoofElemente).Origin_cm.X).ToString("")
         ' The y axis is flipped and measured to the lower edge of the module. With Origin_cm.Y =
         ' 800, position.Y = 5000 mm and a height of 1700 mm, the value is 800 - 500 - 170 = 130.
-        .Main_Fenster.PVobjektposition_y.value = (CType(p_RoofElemente, RoofElemente).Origin_cm.Y - sender.position.Y / 10 - sender.sizeInMM.Height / 10).ToString("")
+        .Main_Fenster.PVobjektposition_y.value = (CType(p_RoofElemente, RoofElemente).Origin_cm.Y - CSng(sender.position.Y) / 10 - sender.sizeInMM.Height / 10).ToString("")
         .Main_Fenster.btnLoeschen.Enabled = True
         .Main_Fenster.btnUebernehmen.Enabled = False
         .Main_Fenster.Raster_mm = .Dachzeichnung.Raster_mm

@@ -51,6 +51,17 @@ Partial Public Class Projekt
         Return l_Dach IsNot Nothing AndAlso l_Dach.Dachart = Galnelio.Typ.Dachart.KRUEPPELWALMDACH
     End Function
 
+    ''' <summary>Die Artikel des Projekts, jeder einmal (aus der Stückliste des ganzen Projekts), wie der ERP-Export (ModPVscout.12) sie dem Auftrag mitgibt.</summary>
+    Public Function getArtikelPrototypen() As List(Of Galnelio.Artikel.Artikel)
+        Dim l_Artikel As New List(Of Galnelio.Artikel.Artikel)
+        Dim l_Stueckliste As Galnelio.Stueckliste.BillOfMaterials = Me.getStuecklisteByID(-1, -1)
+        If l_Stueckliste Is Nothing OrElse l_Stueckliste.Items Is Nothing Then Return l_Artikel
+        For Each l_Item As Galnelio.Stueckliste.BillOfMaterialsItem In l_Stueckliste.Items
+            If l_Item IsNot Nothing AndAlso l_Item.Artikel IsNot Nothing AndAlso Not l_Artikel.Contains(l_Item.Artikel) Then l_Artikel.Add(l_Item.Artikel)
+        Next
+        Return l_Artikel
+    End Function
+
     ''' <summary>Kennung eines Datenbankartikels, der nicht gesetzt ist (Projekt.7: kein Zählerartikel).</summary>
     Public Const DB_ID_UNBEKANNT As Integer = -1
 
