@@ -71,24 +71,24 @@ Partial Public Class Projekt
     End Function
 
     ''' <summary>Die Anlage der Wirtschaftlichkeitsdaten (ohne Daten keine), wie Projekt.8 sie vergleicht: gleich, wenn es dieselbe Anlage ist.</summary>
-    Public Class AnlagenDaten
+    Public Class AnlageVergleich
         Public ReadOnly Property Anlage As Galnelio.Wirtschaftlichkeit.Konverter.Anlage
         Public Sub New(ByVal p_Anlage As Galnelio.Wirtschaftlichkeit.Konverter.Anlage)
             Me.Anlage = p_Anlage
         End Sub
-        Public Shared Operator =(ByVal p_A As AnlagenDaten, ByVal p_B As AnlagenDaten) As Boolean
+        Public Shared Operator =(ByVal p_A As AnlageVergleich, ByVal p_B As AnlageVergleich) As Boolean
             Dim l_A As Object = If(p_A Is Nothing, Nothing, p_A.Anlage)
             Dim l_B As Object = If(p_B Is Nothing, Nothing, p_B.Anlage)
             Return Object.Equals(l_A, l_B)
         End Operator
-        Public Shared Operator <>(ByVal p_A As AnlagenDaten, ByVal p_B As AnlagenDaten) As Boolean
+        Public Shared Operator <>(ByVal p_A As AnlageVergleich, ByVal p_B As AnlageVergleich) As Boolean
             Return Not (p_A = p_B)
         End Operator
     End Class
-    Public ReadOnly Property Anlage As AnlagenDaten
+    Public ReadOnly Property Anlage As AnlageVergleich
         Get
-            If Me.Wirtschaftlichkeitsdaten Is Nothing Then Return New AnlagenDaten(Nothing)
-            Return New AnlagenDaten(Me.Wirtschaftlichkeitsdaten.Anlage)
+            If Me.Wirtschaftlichkeitsdaten Is Nothing Then Return New AnlageVergleich(Nothing)
+            Return New AnlageVergleich(Me.Wirtschaftlichkeitsdaten.Anlage)
         End Get
     End Property
 
