@@ -56,7 +56,7 @@ Partial Public Class UserGestellsystemWelvotiaGarleren
       ' load calculation gets Nothing as its culture.
       Dim ci As System.Globalization.CultureInfo = Nothing
       Try
-        ci = New System.Globalization.CultureInfo(Projekt.Sprache.Kulturname, Projekt.Sprache.BenutzerEinstellungen)
+        ci = New System.Globalization.CultureInfo(Projekt.Land.Sprache, True)
       Catch ex As Exception
         ci = Nothing
       End Try
