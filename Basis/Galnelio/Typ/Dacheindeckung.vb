@@ -71,6 +71,12 @@ Namespace Galnelio.Typ
             Return Not Base.Equals(p_objA, p_objB)
         End Operator
 
+        ' Aus den Aufrufern (Bildschirm RALLATIX): alle Dacheindeckungen in der Reihenfolge ihrer Deklaration.
+        Public Shared Function getAlle() As Dacheindeckung()
+            Return New Dacheindeckung() {BIBERSCHWANZ, TRAPEZBLECH, ZIEGEL_DACHPFANNE, WELLETERNIT, SCHIEFER, KALZIPDACH, BLECHFALZ, MOENCH_NONNE,
+                                          KIESSCHUETTUNG, FOLIE, NICHTBERUECKSICHTIGT, BITUMEN, BITUMENBAHN, TEGALIT, PORTOGHESE, MARSIGLIESE, UNBEKANNT, KEINE}
+        End Function
+
     End Class
 
 End Namespace
