@@ -109,7 +109,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Next
             End If
 
-            If p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.Rahmen.Name = "" Then
+            If p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.Rahmen.TextKey = "" Then
                 For Each m_Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
                     Me.cmbKlemme.Items.Add(m_Klemmsystem)
                 Next
