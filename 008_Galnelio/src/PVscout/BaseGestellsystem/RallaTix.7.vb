@@ -83,9 +83,9 @@ Namespace PVscout.BaseGestellsystem
             ' member of Nothing.
             If Me.IGestellsystem Is Nothing Then Return False
             ' DirectCast throws InvalidCastException when IGestellsystem holds any type other than
-            ' BasisGestellRallaTix. Otherwise the Befestigungsmittel flag alone decides the
+            ' BasisGestellRallaTix. Otherwise the fastener's own check decides the
             ' answer.
-            Return DirectCast(Me.IGestellsystem, Gestellsystem.RALLATIX.BasisGestellRallaTix).Befestigungsmittel
+            Return DirectCast(Me.IGestellsystem, Gestellsystem.RALLATIX.BasisGestellRallaTix).Befestigungsmittel.istBefestigungDirektAufDacheindeckung()
         End Function
 
 #End Region
