@@ -14,6 +14,8 @@ Public Class Schraube
         Blechschraube = 4
         Zylinderkopfschraube = 5
         Niete = 6
+        ' Aus den Aufrufern (Bildschirm Renvotro): die Stockschraube als eigener Schraubentyp.
+        Stockschraube = 7
     End Enum
 
     Private m_Schraubentyp As EnumSchraubenTyp
