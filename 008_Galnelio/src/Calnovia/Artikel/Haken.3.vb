@@ -187,5 +187,8 @@ Namespace Calnovia.Artikel
 			Return istKlemme() OrElse istTrapez() OrElse istWelldach() OrElse istDoppelWelldach() OrElse istFlachdach()
 		End Function
 
+		' Aus den Aufrufern (Calnovia-Datenbank): die Holzdicke bei Aufdachmontage, gehalten wie gelesen.
+		Public Property AufdachmontageHolzerDicke_mm As String
+
 	End Class
 End Namespace

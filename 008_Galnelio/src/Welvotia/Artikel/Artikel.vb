@@ -254,6 +254,16 @@ Namespace Welvotia.Artikel
 
 #End Region
 
+        ' Aus den Aufrufern (GarleRen-Datenbank): die Bezeichnung des Artikels (Beschreibung1) als Text, nie Nothing.
+        Public Function GetArtikelBezeichnungAsString() As String
+            If Me.Beschreibung1 Is Nothing Then Return ""
+            Return If(Me.Beschreibung1.ToString(), "")
+        End Function
+
+        Public Function GetNonNullV5Bezeichnung() As String
+            Return Me.GetArtikelBezeichnungAsString()
+        End Function
+
     End Class  'Artikel
 
 End Namespace

@@ -320,5 +320,16 @@ Namespace Welvotia.Artikel
 
 #End Region
 
+        ' Aus den Aufrufern (GarleRen-Datenbank): die Art der Verblechung als Artikeltyp.
+        Public ReadOnly Property ArtikelTyp As ArtDerVerblechung
+            Get
+                Return Me.ArtDerVerblechung
+            End Get
+        End Property
+
+        ' Aus den Aufrufern: Zuschnitt-Materialnummer und -Oberflächen des Blechs, gehalten wie gesetzt.
+        Public Property ZuschnittMatnrPKT As String = ""
+        Public Property ZuschnittOberflaechenPKT As String = ""
+
     End Class
 End Namespace
