@@ -260,8 +260,10 @@ Namespace Welvotia.Artikel
             Return If(Me.Beschreibung1.ToString(), "")
         End Function
 
+        ' Die GarleRen-Bezeichnung, nach der die Datenbank Artikel sucht, nie Nothing.
         Public Function GetNonNullV5Bezeichnung() As String
-            Return Me.GetArtikelBezeichnungAsString()
+            If Me.Garleren Is Nothing Then Return String.Empty
+            Return Me.Garleren
         End Function
 
     End Class  'Artikel
