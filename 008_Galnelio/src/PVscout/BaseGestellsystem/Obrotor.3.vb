@@ -428,6 +428,13 @@ Partial Public Class Obrotor
         Return l_m * Math.Cos(a) + l_m * Math.Sin(a) / Math.Tan(s)
     End Function
 
+    ' Aus den Aufrufern (Obrotor_Class.berechneStueckliste): die Systemkomponenten eines Feldes sind die Stückliste,
+    ' die das System für dieses Feld berechnet.
+    Public Shared Function berechneSystemKomponentenSTL(ByVal p_Obrotor As Obrotor, ByVal p_Dachzeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung,
+                                                        ByVal p_FeldID As Integer, ByVal r_bill As Galnelio.Stueckliste.BillOfMaterials) As Galnelio.Stueckliste.BillOfMaterials
+        Return p_Obrotor.berechneStueckliste(p_Dachzeichnung, p_FeldID, r_bill)
+    End Function
+
     Private Function mt_ReihenTeilungGrob(ByVal p_Fein As Boolean) As Double
         Return Me.berechneReihenTeilung(p_Fein)
     End Function
