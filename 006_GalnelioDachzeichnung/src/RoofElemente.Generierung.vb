@@ -30,4 +30,14 @@ Partial Public Class RoofElemente
         If Me.ListeBuegel IsNot Nothing Then Me.ListeBuegel.Clear()
     End Sub
 
+    ''' <summary>Nach dem Legen des Gestells durch die Modulfelder (aus dem Aufrufer in 008 geschrieben; der Name sagt nichts Klares): die Elemente werden neu gezeichnet.</summary>
+    Public Sub ErstelleKzuLoecher(ByVal p_a As Boolean)
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Nach dem Legen des Gestells gilt für das Platzieren wieder die ganze gültige Dachfläche (Bereich leer, siehe ErmittlePlatzierungsbereich); aus dem Aufrufer in 008 geschrieben.</summary>
+    Public Sub setzeDachBereichZurueckInnen(ByVal p_Art As Integer)
+        Me.Bereich = RectangleF.Empty
+    End Sub
+
 End Class

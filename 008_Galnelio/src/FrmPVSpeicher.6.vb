@@ -161,6 +161,7 @@ Partial Public Class FrmPVSpeicher
             Me.txtLaenderFreigabe.Clear()
             MyBase.labStatus.Text = String.Empty
         End If
+        Me.HasChanged = False
     End Sub
 
 End Class

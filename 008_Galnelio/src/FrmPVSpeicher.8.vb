@@ -29,7 +29,7 @@ Partial Public Class FrmPVSpeicher
                   tb_Typ.BackColor = Drawing.Color.White
             Else
                   ' The status message is set only on failure.
-                  Call setStatus(m_toString(Strings.LanguageKeyMissingPositionName))
+                  Call setStatus(m_toString(My.Resources.Strings.LanguageKeyMissingPositionName))
             End If
             Return bOk
       End Function

@@ -48,4 +48,30 @@ Partial Public Class FrmPVSpeicher
         Return Me.checkPflichteingaben()
     End Function
 
+    ''' <summary>
+    ''' Ob der Benutzer die Werte des gezeigten Speichers geändert hat: die Eingaben setzen es (Eingabe_Geaendert),
+    ''' schreibeWerte setzt es nach dem Füllen zurück; buSave_Click meldet ohne Änderung nur den Status.
+    ''' </summary>
+    Public Property HasChanged As Boolean
+
+    ''' <summary>Die Eingabefelder, die schreibeWerte füllt, melden ihre Änderung (HasChanged).</summary>
+    Private Sub verbindeEingabenMitHasChanged()
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen}
+            AddHandler feld.TextChanged, AddressOf Me.Eingabe_Geaendert
+        Next
+        For Each feld As System.Windows.Forms.CheckBox In New System.Windows.Forms.CheckBox() {Me.chkDreiphasig, Me.chkInselbetrieb, Me.chkMaxEntladeleistung, Me.chkMaxLadeleistung, Me.chkNotstrom, Me.chkPvLadung}
+            AddHandler feld.CheckedChanged, AddressOf Me.Eingabe_Geaendert
+        Next
+        AddHandler Me.cboStromwert.SelectedIndexChanged, AddressOf Me.Eingabe_Geaendert
+        AddHandler Me.cboSystem.SelectedIndexChanged, AddressOf Me.Eingabe_Geaendert
+    End Sub
+
+    Private Sub Eingabe_Geaendert(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.HasChanged = True
+    End Sub
+
+    ''' <summary>Aus dem Aufrufer (Schließen des Dialogs) geschrieben; der Name nennt keine Arbeit, die Routine tut keine.</summary>
+    Private Sub kaTail()
+    End Sub
+
 End Class

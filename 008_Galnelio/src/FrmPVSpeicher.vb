@@ -120,6 +120,7 @@ Partial Public Class FrmPVSpeicher
         comboAktuell.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
         labSystemArt.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
         comboSystemArt.Font = Style.Font.Allgemein.getDefaultLargeRegularFont
+        Me.verbindeEingabenMitHasChanged()
 
     End Sub
 

@@ -202,6 +202,23 @@ Partial Public Class UserGeneratorDaten
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()
     End Function
 
+    ''' <summary>
+    ''' Die Montageoptionen folgen der Wahl (aus dem Wechsel der Dachkonstruktion geschrieben, wie schreibeWerteAufGui sie
+    ''' setzt): Modulausrichtung und Aufständerwinkel gelten nur bei aufgeständerter Montage auf dem Flachdach, dachparallel nicht.
+    ''' </summary>
+    Private Sub setCoplanareAufstaenderTage()
+        cbModulausrichtung.Enabled = rbpMontageFlachdach.Checked
+        numAufstaenderwinkel.Enabled = rbpMontageFlachdach.Checked
+    End Sub
+
 End Class
 
-
+''' <summary>
+''' Die Wellentypen der Dacheindeckung für die Auswahl der Generatordaten (aus initMaterialart geschrieben): die gewellte
+''' Eindeckung, die Galnelio.Typ.Dacheindeckung kennt (Welleternit).
+''' </summary>
+Public Class WelleTypBaseDefinition
+    Public Shared Function getWellenTypen() As Object()
+        Return New Object() {Galnelio.Typ.Dacheindeckung.WELLETERNIT}
+    End Function
+End Class

@@ -223,5 +223,143 @@ Partial Class UserDachZeichnung
         Me.Roof1.Refresh()
     End Sub
 
+    ' ---- Aus den Aufrufern geschrieben (pvgen14) ----
+
+    ''' <summary>
+    ''' Berechnet das Gestell des gelegten Systems (Modus GalnelioGestellsystemDll, aus UserDachZeichnung.10 geschrieben):
+    ''' das System setzt seine Statik und verteilt die Dachhaken gleichmäßig auf der Zeichnung.
+    ''' </summary>
+    Private Sub berechneGestellsystem(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem)
+        p_Gestellsystem.berechneUndSetzeStatik()
+        p_Gestellsystem.vereinheitlicheDachhackenVerteilung(Me.Roof1.RoofElemente)
+    End Sub
+
+    ''' <summary>
+    ''' Modus ExterneDLLVelterex (aus UserDachZeichnung.10 geschrieben): die externe Berechnung gibt es hier nicht;
+    ''' das Gestell wird gesetzt (setzeGestellVelterex) und die Zeichnung neu dargestellt.
+    ''' </summary>
+    Private Sub berechneGestellsystemVelterex()
+        Me.setzeGestellVelterex()
+        Me.aktualisiereDarstellung()
+    End Sub
+
+    ''' <summary>
+    ''' Die Aufständerungen der Zeichnung (Modus AufstaenderungBerechnenAlt, aus UserDachZeichnung.10 geschrieben): jede
+    ''' Querschiene steht auf einer Stütze (wie erzeugeBodenschienenFrei sie zählt); ihre Anzahl geht mit den Dachhaken in
+    ''' die Bedarfsliste der Aufständerung (erstelleBedarfsListeAufstaenderung).
+    ''' </summary>
+    Private Sub setAufstaenderungenVonPVGenerator(ByVal p_DatenZ As Galnelio.Dachzeichnung.Data.Dachzeichnung)
+        Dim anzStuetzen As Integer = 0
+        If p_DatenZ.ListeSchienen IsNot Nothing Then
+            For Each schiene As Galnelio.Dachzeichnung.Data.Rail In p_DatenZ.ListeSchienen
+                If schiene.ArtDerSchiene = Global.Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene Then anzStuetzen += 1
+            Next
+        End If
+        Me.erstelleBedarfsListeAufstaenderung(p_DatenZ, anzStuetzen)
+    End Sub
+
+    ''' <summary>
+    ''' Prüft die Spannweiten der Schienen (SchienenspannweitenHerstellerUebergreifendPruefen, aus Roof1_eventSpannWeitenPruefen
+    ''' geschrieben); die Meldungen gehen in den Status der Ansicht und werden gezeigt.
+    ''' </summary>
+    Private Function PluginStatischeSpannweiteOk(ByVal p_Ansicht As UserDachZeichnung, ByVal p_Elemente As Galnelio.Dachzeichnung.RoofElemente) As Boolean
+        Dim ret As Boolean = True
+        Dim meldungen As New List(Of Galnelio.Controls.StatusMonitor.Objekt)
+        p_Ansicht.SchienenspannweitenHerstellerUebergreifendPruefen(ret, meldungen, p_Elemente)
+        p_Ansicht.Status.Meldungen.AddRange(meldungen)
+        p_Ansicht.Status.Browse()
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' Haken pro m² für Welvotia Garleren (aus WelvotiaAufDachmodusAenderungReagiert geschrieben), wie die Prüfung für
+    ''' Zenlalio: die gültigen Befestigungspunkte durch die Fläche der statischen Modulfelder gegen die Haken pro m² des
+    ''' Systems (Garleren.HakenProQm); mit Dialog werden die Meldungen gezeigt.
+    ''' </summary>
+    Private Function PluginHakenProQmPruefenWelvotia(ByVal p_Ansicht As UserDachZeichnung, ByVal p_Daten As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_mitDlgAnzeigen As Boolean) As Boolean
+        Dim ret As Boolean = True
+        Dim modulflaecheQm As Double = 0
+        Dim anzahlHaken As Integer = 0
+        If p_Ansicht.StatikModulfelder IsNot Nothing Then
+            For Each statikfeld As PVscout.Gestellsystem.StatischesModulfeld In p_Ansicht.StatikModulfelder
+                modulflaecheQm += statikfeld.GeneratorFlaeche_m2
+            Next
+        End If
+        For Each rafter As Galnelio.Dachzeichnung.Controls.RafterPoint In p_Ansicht.Roof1.RoofElemente.RafterPoints
+            If rafter.BefestigungspunktGueltig Then anzahlHaken += 1
+        Next
+        Dim hakenProQm As Double = anzahlHaken / modulflaecheQm
+        Dim gui_bis As Double = CDbl(DirectCast(p_Daten.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).HakenProQm)
+        If gui_bis > hakenProQm Then
+            Dim msg As New Galnelio.Controls.StatusMonitor.Message(My.Resources.Namen.Warnung, String.Format(My.Resources.Namen.hakenProQmMax, gui_bis, Math.Round(hakenProQm, 2)), My.Resources.Namen.PluginProjekt, True, My.Resources.Namen.MehrInformationen)
+            p_Ansicht.Status.Meldungen.Add(New Galnelio.Controls.StatusMonitor.Objekt(msg, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
+            ret = False
+        End If
+        If p_mitDlgAnzeigen Then p_Ansicht.Status.Browse()
+        Return ret
+    End Function
+
+    ''' <summary>Nach dem Sprachwechsel wird die Zeichnung mit ihren Platzierungsangaben neu gezeichnet (aus dem Aufrufer geschrieben).</summary>
+    Private Sub PluginModulplazierungsParameterAnpassen(ByVal p_Roof As Galnelio.Dachzeichnung.UserRoofComplete)
+        p_Roof.Refresh()
+    End Sub
+
+    ''' <summary>Beim Verlassen der Ansicht wird die Auswahl der Störobjekte aufgehoben (wie resetMarkersTyp die der Module).</summary>
+    Private Sub resetComponentsTypeDachobjekt(ByVal p_RoofElements As Galnelio.Dachzeichnung.RoofElemente)
+        If p_RoofElements.ListeStoerObjekte Is Nothing Then Return
+        For Each objekt As Galnelio.Dachzeichnung.Controls.Dachobjekt In p_RoofElements.ListeStoerObjekte
+            objekt.Selected = False
+        Next
+        p_RoofElements.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Die Eingabeelemente der Ansicht, die nur mit geladener Zeichnung bearbeitbar sind (aus schreibeWerteAufGui geschrieben):
+    ''' reloadListeisEditable schaltet sie nach dem Laden frei oder sperrt sie.
+    ''' </summary>
+    Friend ReadOnly ListeUserControlDachzeichnung As New List(Of System.Windows.Forms.Control)
+
+    Private Sub reloadListeisEditable(ByVal p_Liste As List(Of System.Windows.Forms.Control))
+        For Each element As System.Windows.Forms.Control In p_Liste
+            element.Enabled = Me.PDatenDachzeichnung IsNot Nothing
+        Next
+    End Sub
+
 End Class
+End Namespace
+
+Namespace GUI.PVGenerator
+    ''' <summary>
+    ''' Die Auflistungen der Zeichnung, die ein Raster zeigt (Pfeile, Modulfelder des AluGrid), werden vor dem Legen des Gestells
+    ''' neu aufgebaut (aus UserDachZeichnung.14 geschrieben): sie werden geleert, die Modulfelder füllen sie beim Legen wieder.
+    ''' </summary>
+    Public Module DachzeichnungAuflistungen
+        <System.Runtime.CompilerServices.Extension()>
+        Public Sub UpdateGrid(ByVal p_Liste As List(Of Galnelio.Dachzeichnung.Data.Item))
+            If p_Liste IsNot Nothing Then p_Liste.Clear()
+        End Sub
+
+        <System.Runtime.CompilerServices.Extension()>
+        Public Sub AktualisiereGrid(ByVal p_Liste As List(Of Galnelio.Dachzeichnung.Data.Modulfield))
+            If p_Liste IsNot Nothing Then p_Liste.Clear()
+        End Sub
+
+        Private ReadOnly s_KlemmungKurzeSeite As New System.Runtime.CompilerServices.ConditionalWeakTable(Of Galnelio.[Interface].Gestellsystem.IGestellsystem, Object)
+
+        ''' <summary>
+        ''' Ob das Gestellsystem die Module an der kurzen Seite klemmt (aus UserDachZeichnung.13 geschrieben): gehaltener Wert je
+        ''' System, nein bis setKlemmungKurzeSeite ihn setzt; kein System dieses Codes gibt ihn an.
+        ''' </summary>
+        <System.Runtime.CompilerServices.Extension()>
+        Public Function KlemmungKurzeSeite(ByVal p_Gestell As Galnelio.[Interface].Gestellsystem.IGestellsystem) As Boolean
+            Dim wert As Object = Nothing
+            Return s_KlemmungKurzeSeite.TryGetValue(p_Gestell, wert) AndAlso CBool(wert)
+        End Function
+
+        <System.Runtime.CompilerServices.Extension()>
+        Public Sub setKlemmungKurzeSeite(ByVal p_Gestell As Galnelio.[Interface].Gestellsystem.IGestellsystem, ByVal p_Wert As Boolean)
+            s_KlemmungKurzeSeite.Remove(p_Gestell)
+            s_KlemmungKurzeSeite.Add(p_Gestell, p_Wert)
+        End Sub
+    End Module
 End Namespace

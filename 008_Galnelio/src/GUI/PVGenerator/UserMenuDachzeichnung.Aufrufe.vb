@@ -103,5 +103,17 @@ Partial Public Class UserMenuDachzeichnung
         p_Menue.HinweisText = p_Text
     End Sub
 
+    ''' <summary>
+    ''' Der Nennleistungsvorschlag mit oder ohne Speicher (aus den Menüeinträgen geschrieben): das Menü gibt die Anfrage wie
+    ''' seine übrigen Einträge als Ereignis an die Ansicht weiter, die die Dachzeichnung hält.
+    ''' </summary>
+    Public Event eventMenuDachzeichnungNennleistungsvorschlag(ByVal p_mitAkku As Boolean)
+
+    Private Sub berechneNennleistungsVorschlag(ByVal p_mitAkku As Boolean)
+        RaiseEvent eventWaitingStatusChanged(True)
+        RaiseEvent eventMenuDachzeichnungNennleistungsvorschlag(p_mitAkku)
+        RaiseEvent eventWaitingStatusChanged(False)
+    End Sub
+
 End Class
 End Namespace

@@ -50,5 +50,30 @@ Partial Public Class UserPVSpeicherFilter
         p_Control.UseWaitCursor = p_Laedt
     End Sub
 
+    ''' <summary>
+    ''' Die Spalte der Auswahlknöpfe der Herstellerliste (aus initListview geschrieben): die Spalte steht, die Zeilen bekommen
+    ''' ihre Felder beim Füllen; weitere Knöpfe legt dieser Code nicht an.
+    ''' </summary>
+    Private Sub initRadioBtns()
+    End Sub
+
+    ''' <summary>Die Seite, deren gewählte Speicher das Projekt übernimmt (aus SaveMe geschrieben): diese Filterseite.</summary>
+    Private Function getSelectedAnlageUserControl() As UserPVSpeicherFilter
+        Return Me
+    End Function
+
+    ''' <summary>
+    ''' Schreibt den gewählten Speicher der Seite ins Projekt (aus SaveMe geschrieben): der erste der angehakten Speicher
+    ''' (getGewaehltePVSpeicher) wird der Speicher des Projekts, ohne Auswahl keiner.
+    ''' </summary>
+    Private Sub selectProjektSpeicherAnlageAktivierteKomponenten(ByVal p_Projekt As Projekt, ByVal p_Seite As UserPVSpeicherFilter)
+        Dim gewaehlte As List(Of Galnelio.Interface.Elektrik.IPvSpeicher) = p_Seite.getGewaehltePVSpeicher()
+        If gewaehlte IsNot Nothing AndAlso gewaehlte.Count > 0 Then
+            p_Projekt.PVSpeicher = TryCast(gewaehlte(0), Galnelio.Artikel.PvSpeicher)
+        Else
+            p_Projekt.PVSpeicher = Nothing
+        End If
+    End Sub
+
 End Class
 End Namespace

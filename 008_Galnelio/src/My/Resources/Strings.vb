@@ -10,6 +10,12 @@ Namespace My.Resources
 
         Private ReadOnly m_ResourceManager As New Global.System.Resources.ResourceManager("My.Resources.Strings", GetType(Strings).Assembly)
 
+        Friend ReadOnly Property LanguageKeyMissingPositionName() As String
+            Get
+                Return m_ResourceManager.GetString("LanguageKeyMissingPositionName")
+            End Get
+        End Property
+
         Friend ReadOnly Property StackTrace() As String
             Get
                 Return m_ResourceManager.GetString("StackTrace")
