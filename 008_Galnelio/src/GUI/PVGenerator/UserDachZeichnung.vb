@@ -63,7 +63,7 @@ Partial Public Class UserDachZeichnung
         Me.Roof1.DachName = "Dach"
         Me.Roof1.Dachneigung = 25
         Me.Roof1.Dock = System.Windows.Forms.DockStyle.Fill
-        GeneratorMontage1.Bezeichnung = "Montage"
+        GeneratorMontage1 = Galnelio.Dachzeichnung.Typ.GeneratorMontage.DACHPARALLEL ' Bezeichnung "Montage": GeneratorMontage is an enum here, its value's name is its description
         Me.Roof1.GeneratorMontage = GeneratorMontage1
         Me.Roof1.GridAbstand = 5000
         Me.Roof1._LetzteModulAusrichtung = 0
