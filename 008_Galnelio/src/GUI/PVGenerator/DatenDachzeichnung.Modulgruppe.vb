@@ -11,12 +11,5 @@ Namespace PVscout.Dachzeichnung
             Return Me.UebergreifendeGruppe
         End Function
 
-        ''' <summary>Eine Kopie des Dachs unter der Bezeichnung (aus ModPVscout.35 geschrieben; die beiden Schalter ändern an der Kopie nichts).</summary>
-        Public Function Kopie(ByVal p_Bezeichnung As String, ByVal p_a As Boolean, ByVal p_b As Boolean) As DatenDachzeichnung
-            Dim kopieDach As New DatenDachzeichnung(Me)
-            kopieDach.Bezeichnung = p_Bezeichnung
-            Return kopieDach
-        End Function
-
     End Class
 End Namespace

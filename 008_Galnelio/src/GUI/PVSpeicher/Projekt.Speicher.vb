@@ -4,16 +4,16 @@
 Partial Public Class Projekt
 
     ''' <summary>Eine Anlage des Projekts: ein Dach mit seinem Modul.</summary>
-    Public Class Anlage
+    Public Class AnlageMitModul
         Public Property PVModul As Galnelio.Artikel.PVModul
     End Class
 
     ''' <summary>Die Anlagen des Projekts, eine je Dach (Dachzeichnungen) mit dem Modul des Dachs.</summary>
-    Public ReadOnly Property Anlagen As List(Of Anlage)
+    Public ReadOnly Property Anlagen As List(Of AnlageMitModul)
         Get
-            Dim liste As New List(Of Anlage)
+            Dim liste As New List(Of AnlageMitModul)
             For Each dach As Galnelio.Dachzeichnung.Data.Dachzeichnung In Me.Dachzeichnungen
-                liste.Add(New Anlage With {.PVModul = TryCast(dach.PVModul, Galnelio.Artikel.PVModul)})
+                liste.Add(New AnlageMitModul With {.PVModul = TryCast(dach.PVModul, Galnelio.Artikel.PVModul)})
             Next
             Return liste
         End Get
