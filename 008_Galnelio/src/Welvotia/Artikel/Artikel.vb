@@ -254,6 +254,18 @@ Namespace Welvotia.Artikel
 
 #End Region
 
+        ' Aus den Aufrufern (GarleRen-Datenbank): die Bezeichnung des Artikels (Beschreibung1) als Text, nie Nothing.
+        Public Function GetArtikelBezeichnungAsString() As String
+            If Me.Beschreibung1 Is Nothing Then Return ""
+            Return If(Me.Beschreibung1.ToString(), "")
+        End Function
+
+        ' Die GarleRen-Bezeichnung, nach der die Datenbank Artikel sucht, nie Nothing.
+        Public Function GetNonNullV5Bezeichnung() As String
+            If Me.Garleren Is Nothing Then Return String.Empty
+            Return Me.Garleren
+        End Function
+
     End Class  'Artikel
 
 End Namespace
