@@ -48,7 +48,7 @@ Namespace Obrotor.Artikel
 
         Public Overrides Function ReadXmlSelect(ByVal p_reader As XmlReader) As Boolean
             Select Case p_reader.LocalName
-                Case Galnelio.Artikel.Unterkonstruktion.c_NodeUnterkonstruktion
+                Case "Unterkonstruktion" ' the generic substructure node (its own name, as LANNELIA/SelraRio read it)
                     ' A nested generic Unterkonstruktion node is read into this same object, not
                     ' into a new one.
                     ReadXml(p_reader)

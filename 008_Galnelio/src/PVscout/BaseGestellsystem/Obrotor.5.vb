@@ -166,12 +166,12 @@ Namespace PVscout.BaseGestellsystem
             ' Wall-hook projects derive loads from the snow and wind zones only; others use the
             ' site and the roof.
             If ModPVscout.g_projekt.IsWandhaken Then
-                Lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(cic, p_Projekt.Schneelastzone, p_Projekt.Windlastzone)
+                Lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(cic, holeWinddruckManuell(p_Projekt), holeSchneelastAmBodenManuell(p_Projekt)) ' the zones hold no kN value: the project's wind and snow values, as Mach1 reads them
             Else
                 Lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(cic, s, d, True, False)
             End If
 
-            fLastfaktor = Lastberechnung.Lastfaktor
+            fLastfaktor = Lastberechnung.Gesamtlast_kN_pro_m2 ' 003's sum of snow and wind load on the roof
 
             blechart = Blechart.Stahl
             If p_dz.BasisMaterial = Galnelio.Typ.Materialart.Aluminium Then

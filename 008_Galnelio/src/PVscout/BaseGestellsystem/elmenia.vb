@@ -210,7 +210,7 @@ Public Class elmenia
     Overrides ReadOnly Property GestellsystemName As String
         Get
             ' The name comes from the language table, so it follows the language selected there.
-            Return Berechnung.Übersetzung.Sprache.getInstance().getMsg(1194)
+            Return Global.PVscout.Sprache.Sprache.getText(1194) ' the project's text lookup by number
         End Get
     End Property
 

@@ -315,7 +315,7 @@ Namespace PVscout.Gestellsystem.MiveTro
             Next
             ' If no control module matches, the translated message is thrown instead of returning
             ' Nothing.
-            If ctrlModul Is Nothing Then Throw New System.Exception(Translation.Translation.TXT_PruefungUmhaengung)
+            If ctrlModul Is Nothing Then Throw New System.Exception(Galnelio.Translation.Translation.TXT_PruefungUmhaengung)
             Return ctrlModul
         End Function
 
