@@ -360,7 +360,7 @@ Partial Class UserGestellsystemCalnovia
             ' An angle of exactly fifteen degrees selects the 15° option; any other angle selects
             ' the other option. For non-AluGrid constructions neither option is changed.
             If TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid OrElse TypeOf CalnoviaGestell.IGestellsystem Is PVscout.Gestellsystem.Calnovia.AluGridPlus Then
-                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).Einstellungen.Aufstaenderungswinkel = Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
+                If CType(CalnoviaGestell.IGestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).Berechnungen.Aufstaenderungswinkel_Grad = Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN Then
                     Me.rb_AluGrid_15Grad.Checked = True
                 Else
                     Me.rb_AluGrid_SonstigerWinkel.Checked = True

@@ -130,7 +130,7 @@ Partial Public Class UserGestellsystemObrotor
 
     Private Sub initRegisterkarte()
         If LizenzManager.AufstaenderungFreigeschaltet() Then
-            Registerkarten.AddUeberschrift(Uebersetzung.getText(241, 242, 236))
+            Me.rkRegisterkarten.Title = Uebersetzung.getText(241, 242, 236) ' the heading of the tab bar
         End If
 
         Me.rkRegisterkarten.AddRegisterkarte("", "")

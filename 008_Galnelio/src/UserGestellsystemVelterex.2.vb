@@ -130,8 +130,8 @@ Partial Public Class UserGestellsystemVelterex
     End Function
 
     Private Sub saveVelterexLogin()
-        Dim daten As New Galnelio.Kontakt.VelterexLogindaten(CStr(Me.tbVelterexLoginName.Text), CStr(Me.tbVelterexKennwort.Text))
-        Me.speichereLogindaten(daten)
+        Dim daten As New Galnelio.Kontakt.VelterexLogindaten() With {.Username = CStr(Me.tbVelterexLoginName.Text), .Passwort = CStr(Me.tbVelterexKennwort.Text)}
+        Me.VelterexLogin = daten ' the login store of the screen (VelterexLogin saves it to the user data folder)
     End Sub
 
     ''' <summary>

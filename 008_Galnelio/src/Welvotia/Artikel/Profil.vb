@@ -81,7 +81,7 @@ Partial Public Class Profil
             m_Oberflaeche.ReadXml(p_reader)
         ElseIf localname = "Position" Then
             m_Position = New Galnelio.Typ.Richtung
-            m_Position.ReadXml(p_reader)
+            m_Position = CType([Enum].Parse(GetType(Galnelio.Typ.Richtung), p_reader.ReadElementContentAsString().Trim()), Galnelio.Typ.Richtung) ' Richtung is an enum: its name is the element text
 
             '######################################################################################################
             '###########################################Eigenschaft################################################
@@ -129,9 +129,9 @@ Partial Public Class Profil
             writer.WriteEndElement()
         End If
 
-        If Me.Position Is Nothing = False Then
+        If Me.Position <> Galnelio.Typ.Richtung.UNBEKANNT Then
             writer.WriteStartElement("Position")
-            Me.Position.WriteXml(writer)
+            writer.WriteString(Me.Position.ToString())
             writer.WriteEndElement()
         End If
 

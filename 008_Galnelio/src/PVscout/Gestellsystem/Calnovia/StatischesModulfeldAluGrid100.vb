@@ -227,7 +227,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                     If Not Vertrieblung_Strecken.ContainsKey(untereYBalken) Then
                         Vertrieblung_Strecken.Add(untereYBalken, New List(Of Galnelio.Dachzeichnung.Strecke))
                     End If
-                    streckenLaenge = Gestellsystem.Berechnungen(modulReihe.AnzahlElemente)
+                    streckenLaenge = Gestellsystem.Berechnungen.Schienenlaenge_mm(modulReihe.AnzahlElemente)
                     streckenStart = modulReihe.X_Links_mm
                     streckenLaenge = modulReihe.X_Rechts_mm - modulReihe.X_Links_mm
                     Vertrieblung_Strecken(obereYBalken).Add(New Galnelio.Dachzeichnung.Strecke(streckenStart, modulReihe.X_Links_mm + streckenLaenge))
