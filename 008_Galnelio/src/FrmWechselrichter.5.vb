@@ -83,10 +83,11 @@ Partial Public Class FrmWechselrichter
         txtBluetooth.Text = IIf(p_wr.Bluetooth, JA, NEIN)
         txtPCMCIA.Text = IIf(p_wr.PCMCIA, JA, NEIN)
         txtGuarantyPeriod.Text = p_wr.GarantiePeriod.ToString()
-        txtWirkungsgradMax.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax(0))
-        txtWirkungsgradMaxStern.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax(1))
-        txtWirkungsgradEuro.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro(0))
-        txtWirkungsgradEuroStern.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro(1))
+        ' The article holds one maximum and one European efficiency (no star-connection pair): the Stern boxes stay empty.
+        txtWirkungsgradMax.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax)
+        txtWirkungsgradMaxStern.Text = String.Empty
+        txtWirkungsgradEuro.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro)
+        txtWirkungsgradEuroStern.Text = String.Empty
         txtWirkungsgradCec.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradCec(0))
         txtWirkungsgradMPPT.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMPPT(0))
         txtLeistungsfaktor.Text = DatenUmrechnung.ArrToStr(p_wr.Leistungsfaktor(0))

@@ -177,7 +177,8 @@ Partial Public Class FrmWechselrichter
                 ' line breaks.
                 art.Bezeichnung = art.Bezeichnung.Replace(vbCr, "").Replace(vbLf, "").Replace(ascii13, "").Replace(ascii10, "")
 
-                If p_Wechselrichter.Hersteller.ObjectID = valueManager.getObjectIdFromHerstellerString(Galnelio.Hersteller.E_Hersteller.Other) Then
+                ' The article holds its maker as text: the maker entry "Other" is compared by its name.
+                If String.Equals(p_Wechselrichter.Hersteller, "Other") Then
                     ' For manufacturer "Other", the name is taken from the combo box, which must
                     ' have a selection.
                     p_Wechselrichter.BezHersteller = cboBenutzerHersteller.SelectedItem.ToString

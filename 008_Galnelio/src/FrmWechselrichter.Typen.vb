@@ -51,6 +51,13 @@ Namespace Galnelio.Artikel
                 Return Typbezeichnung
             End Get
         End Property
+
+        ''' <summary>Geschrieben nach dem Aufrufer (FrmWechselrichter.6.vb, buEditNichtEigeneWR_Click); nichts erreicht ihn: das Netz, in das der Wechselrichter einspeist, mit seiner Kennung (0, bis Daten sie setzen).</summary>
+        Public Property Netz As New NetzEintrag
+
+        Public Class NetzEintrag
+            Public Property ObjectID As Integer
+        End Class
     End Class
 
     Partial Public Class Verbindung

@@ -149,8 +149,9 @@ Partial Public Class FrmWechselrichter
         WR.UAusgangsspannung = txtAusgangsspannung.getValueAsDecimal()
         WR.IAusgangsstromMaximal = txtAusgangsstromMax.getValueAsDecimal()
         WR.PEigenverbrauchNacht = txtEigenverbrNacht.getValueAsDecimal()
-        ' UNBEKANNT is passed as the default value for the phase count.
-        WR.AnzahlPhasen = cmbAnzahlPhasen.getValueAsEnum(Galnelio.Typ.Anschluss.UNBEKANNT)
+        ' UNBEKANNT is passed as the default value for the phase count; the count is the number the
+        ' chosen entry's text starts with (0 for UNBEKANNT).
+        WR.AnzahlPhasen = CInt(Val(cmbAnzahlPhasen.getValueAsEnum(Galnelio.Typ.Anschluss.UNBEKANNT).ToString()))
         WR.Nennspannung = txtNennspannung.getValueAsDecimal()
         WR.UNennspannungMax = txtNennspannungMax.getValueAsDecimal()
         WR.FrequenzNenn = txtFrequenz.getValueAsDecimal()
