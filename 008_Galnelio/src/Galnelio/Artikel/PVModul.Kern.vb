@@ -1,6 +1,61 @@
 Namespace Galnelio.Artikel
 
+    ' The module article is the module the roof drawing holds (Data.Dachzeichnung.PVModul As Zeichnung.IPVModul; UserRoofComplete.setzePVModul,
+    ' ModPVscout.18/Projekt.2/.5 read it there): its values under the drawing's names.
     Partial Public Class PVModul
+        Implements Galnelio.Interface.Zeichnung.IPVModul
+
+        Private ReadOnly Property Zeichnung_Modulneigung_grad As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.Modulneigung_grad
+            Get
+                Return 0D
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Technologie As Galnelio.Typ.Zellen Implements Galnelio.Interface.Zeichnung.IPVModul.Technologie
+            Get
+                Return Me.Technologie
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Zellenmaterial As Galnelio.Typ.Zellenmaterial Implements Galnelio.Interface.Zeichnung.IPVModul.Zellenmaterial
+            Get
+                Return Me.Zellenmaterial
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Laenge_mm As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.Laenge_mm, Galnelio.Interface.Zeichnung.IPVModul.Length
+            Get
+                Return Me.Laenge_mm
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Breite_mm As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.Breite_mm, Galnelio.Interface.Zeichnung.IPVModul.Width
+            Get
+                Return Me.Breite_mm
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Hersteller As String Implements Galnelio.Interface.Zeichnung.IPVModul.Hersteller
+            Get
+                Return Me.Hersteller
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_Typ As String Implements Galnelio.Interface.Zeichnung.IPVModul.Typ
+            Get
+                Return Me.Typ
+            End Get
+        End Property
+
+        Private ReadOnly Property Zeichnung_leistung As Decimal Implements Galnelio.Interface.Zeichnung.IPVModul.leistung, Galnelio.Interface.Zeichnung.IPVModul.Peak
+            Get
+                Return Me.Leistung
+            End Get
+        End Property
+
+        Private Function Zeichnung_getName() As String Implements Galnelio.Interface.Zeichnung.IPVModul.getName
+            Return Me.getName()
+        End Function
 
         ' Written from its callers (ModPVscout.18 compares the stored BIM modules by name): the module's name.
         Public Function getName() As String
