@@ -93,10 +93,10 @@ Partial Public Class Projekt
         End Function
     End Class
 
-    Public Property Anlagendaten As New AnlagendatenDaten
+    Private m_Anlagendaten As New AnlagendatenDaten
 
     Public Function getAnlagendaten() As AnlagendatenDaten
-        Return Anlagendaten
+        Return m_Anlagendaten
     End Function
 
     ''' <summary>Ob das Projekt als Ausnahme von der Auslastungswarnung gilt (gehalten, False).</summary>
