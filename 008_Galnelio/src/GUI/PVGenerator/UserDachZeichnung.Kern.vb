@@ -28,6 +28,13 @@ Partial Class UserDachZeichnung
         End Function
     End Class
 
+    ''' <summary>Das Projekt der Ansicht, wie die Bedarfsliste der Aufständerung (UserDachZeichnung.20) seine Dachzeichnung liest: die Ansicht selbst (DatenDachzeichnung).</summary>
+    Public ReadOnly Property Projekt As UserDachZeichnung
+        Get
+            Return Me
+        End Get
+    End Property
+
     ' Written from its caller (ModPVScout.37 makes a new drawing when the view has none): the view's generator, held; Nothing until set.
     Public Property Generator As DachzeichnungGenerator
 

@@ -33,6 +33,10 @@ Namespace PVscout.Dachzeichnung
             End If
         End Sub
 
+
+        ' Written from its caller (UserDachZeichnung.20, the stand-up frames' needs: supports and fixings): the needs list of the raised mounting, held apart from the roof's BedarfsListe.
+        Public Property BedarfsListeAufstaenderung As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
+
     End Class
 
 End Namespace
