@@ -16,6 +16,10 @@ Partial Class Kabel
 
     Public Property IstKabelPlazieren As Object
 
+    ' Written from its caller DatenDachzeichnung.AnzahlSonderKabelStrangverschaltung (008): the number of the array area
+    ' the cable belongs to; held (0 until set).
+    Public Property RefAnlBereichNummer As Integer
+
     Public ReadOnly Property GetiId As Integer
         Get
             Return Me.ID

@@ -196,15 +196,15 @@ Namespace PVscout.Dachzeichnung
                 For Each pvGenerator In Me.ListePvGeneratorEinheiten
                     For Each tmpModul In Me.ListePVModule
 
-                        If tmpModul.GeneratorIndex = pvGenerator.Index Then
+                        If tmpModul.ID_PvGeneratorEinheit = pvGenerator.ID Then
 
-                            tmpModul.PV_Generator = pvGenerator
+                            tmpModul.PvGeneratorEinheit = pvGenerator
                             Dim modulExistiert As Boolean = False
 
                             ' The check by Index keeps repeated reads from adding the same module
                             ' twice to a generator.
                             For Each PVModule As Galnelio.Dachzeichnung.Data.PVModul In pvGenerator.PV_Module
-                                If PVModule.Index = tmpModul.Index Then
+                                If PVModule.ID = tmpModul.ID Then
                                     modulExistiert = True
                                     Exit For
                                 End If
