@@ -131,7 +131,7 @@ Partial Public Class UserGestellsystemVelterex
 
     Private Sub saveVelterexLogin()
         Dim daten As New Galnelio.Kontakt.VelterexLogindaten() With {.Username = CStr(Me.tbVelterexLoginName.Text), .Passwort = CStr(Me.tbVelterexKennwort.Text)}
-        Me.VelterexLogin = daten ' the login store of the screen (VelterexLogin saves it to the user data folder)
+        Me.speichereLogindaten(daten)
     End Sub
 
     ''' <summary>
