@@ -6,8 +6,8 @@ Imports Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ
 Public Class WirtschaftlichkeitTest
 
     ''' <summary>10-kWp-Anlage, 15.000 EUR pauschal, 10.000 EUR Annuitätendarlehen über 10 Jahre zu 5 %.</summary>
-    Private Shared Function zehnKWpProjekt() As Projekt
-        Dim l_Projekt As New Projekt
+    Private Shared Function zehnKWpProjekt() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Dim l_Projekt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         l_Projekt.WirtProjektdaten = New Projektdaten With {
             .Anlagentyp = Typ.Anlagentyp.AufGebaeude,
             .Anlagengroesse = 10D,
@@ -69,8 +69,8 @@ Public Class WirtschaftlichkeitTest
     ''' </summary>
     <Fact>
     Public Sub AnalyseOhneInvestitionFuelltAusLeeremProjekt()
-        ModWirtschaftlichkeit.PanelDiagrammFuellen(New Projekt, False)
-        ModWirtschaftlichkeit.PanelTabelleFuellen(New Projekt, False)
+        ModWirtschaftlichkeit.PanelDiagrammFuellen(New Galnelio.Wirtschaftlichkeit.Konverter.Projekt, False)
+        ModWirtschaftlichkeit.PanelTabelleFuellen(New Galnelio.Wirtschaftlichkeit.Konverter.Projekt, False)
 
         Assert.Equal(0D, ModWirtschaftlichkeit.Diagramm.Project.InvestmentCosts())
         Assert.Equal(0, ModWirtschaftlichkeit.Tabelle.Project.Financing.CreditCount)
