@@ -211,6 +211,7 @@ Partial Public Module ModPVscout
     ''' denen das Hauptfenster seine Navigation, Farben und Menüpunkte nimmt.
     ''' </summary>
     Private Sub initPanelMain()
+        prepareTooltip()
         buildNavigation()
         c_FirmenEinstellungen = doStandardEinstellungenLANDANEX()
     End Sub

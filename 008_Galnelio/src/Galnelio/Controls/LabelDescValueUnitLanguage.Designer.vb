@@ -1,4 +1,5 @@
 Namespace Galnelio.Controls
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class LabelDescValueUnitLanguage
     Inherits System.Windows.Forms.UserControl
 

@@ -1,5 +1,6 @@
 Namespace Galnelio.Controls
 
+    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
     Partial Class TextBoxDescValueUnitLanguage
         Inherits System.Windows.Forms.UserControl
 

@@ -149,8 +149,7 @@ Public Class UserHelpFrame
         gr = CreateGraphics()
 
         ' Without settings these fields keep their last values, which are 0 if settings were never
-        ' given. A header height of 0 with the banner enabled makes the gradient rectangle empty,
-        ' and LinearGradientBrush rejects that.
+        ' given. With a header height of 0 no banner is drawn (its gradient rectangle would be empty).
         If Me.m_FrameEinstellungen IsNot Nothing Then
             Me.m_paddingLeft = Me.m_FrameEinstellungen.paddingLeft
             Me.m_paddingTop = Me.m_FrameEinstellungen.paddingTop
@@ -181,7 +180,7 @@ Public Class UserHelpFrame
         Dim rect2 As Rectangle
         Dim linearGradBr As Object
 
-        If Me.m_FrameEinstellungen Is Nothing OrElse Me.m_FrameEinstellungen.fuelleBanner Then
+        If (Me.m_FrameEinstellungen Is Nothing OrElse Me.m_FrameEinstellungen.fuelleBanner) AndAlso Me.m_headerHeight > 0 Then
             ' This is the header outline with the top right corner cut off. Example: Width 200,
             ' both offsets 10, header 30 gives (0,0), (190,0), (200,10), (200,30), (0,30).
             p = New PointF(4) {}
