@@ -54,7 +54,7 @@ Partial Public Module ModPVscout
         Return getAktuellesDach()
     End Function
 
-    ' Written from its caller (ModPVscout.19, after the site changed): the side views are drawn from each roof's own data, so merging them again asks each roof to redraw (nothing is held apart from the roof).
+    ' Written from its caller (ModPVscout.19, after the site changed): a roof's side views (Data.Dachzeichnung.PfadeSeite) are made from its own data each time they are read, so no merged copy is held and there is nothing to merge again.
     Public Sub SeitensichtenZusammenfuegen(ByVal p_Dachzeichnung As Object)
     End Sub
 
