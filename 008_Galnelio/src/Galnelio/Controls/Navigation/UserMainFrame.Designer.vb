@@ -1,4 +1,5 @@
 Namespace Galnelio.Controls.Navigation
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class UserMainFrame
     Inherits PanelWithPictureBox
 

@@ -585,7 +585,8 @@ Partial Public Class UserMainFrame
 
     Public Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
         ' The header title follows the key of the selected element, so it changes whenever the
-        ' selection or the language changes.
+        ' selection or the language changes; before the first selection there is no title.
+        If m_SelectedElement Is Nothing Then Return
         Me.Titel = TryCast(m_SelectedElement, UserControl).TextKey
     End Sub
 #End Region
