@@ -141,10 +141,11 @@ Partial Public Module ModPVscout
     End Function
 
     ''' <summary>
-    ''' Appends a field to a line: the separator goes between fields, not before the first.
+    ''' Appends a field to a line: the separator goes between fields, not before the first field
+    ''' of a line (the text may hold the lines before, each ending in a line break).
     ''' </summary>
     Friend Function sepFuegeAnStringAn(ByVal p_Text As String, ByVal p_Anhang As String, ByVal p_Separator As String) As String
-        If String.IsNullOrEmpty(p_Text) Then Return p_Anhang
+        If String.IsNullOrEmpty(p_Text) OrElse p_Text.EndsWith(vbLf) Then Return p_Text & p_Anhang
         Return p_Text & p_Separator & p_Anhang
     End Function
 
