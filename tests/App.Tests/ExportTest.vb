@@ -41,4 +41,37 @@ Public Class ExportTest
                       ""}, l_Liste.Split({Galnelio.Translations.C_NEWLINE}, StringSplitOptions.None))
     End Sub
 
+    ''' <summary>
+    ''' Der ERP-Auftrag (QuavitecSharp, doOrderDataExportQuavitecSharp in ModPVscout.12): der Auftrag
+    ''' aus Kunde, Projekt, Artikeln und Stückliste, mit dem Serialisierer der Datenbanken in eine
+    ''' Datei geschrieben, hält Auftragsnummer (Projektnummer "0042" als Zahl 42), Kommission
+    ''' (Projektname), Liefertag (heute) und je Position einen Satz: Anzahl mit Einheit (Stück "Stk",
+    ''' Meter "m"); eine Artikelnummer mit TEXT gibt eine Textposition mit Preis und Namen.
+    ''' </summary>
+    <Fact>
+    Public Sub ErpAuftragHaeltJePositionEinenSatz()
+        Dim l_Kabel As New Galnelio.Artikel.Kabel With {.Einheit = Galnelio.Typ.Unit.METER_DREI_NKST}
+        Dim l_Text As New Galnelio.Artikel.Artikel With {.Preis = 150D}
+        Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterials("Stückliste", -1, -1)
+        l_Liste.joinItem(position(New Galnelio.Artikel.Artikel, "M-300", "Modul 300 W", 20D))
+        l_Liste.joinItem(position(l_Kabel, "K-6", "Solarkabel 6 mm²", 25D))
+        l_Liste.joinItem(position(l_Text, "TEXT-1", "Montage", 1D))
+        Dim l_Projekt As New Galnelio.Kontakt.Projektdaten With {.Projektnummer = "0042", .Projektname = "Haus Süd"}
+        Dim l_Auftrag As New Galnelio.ERP.OrderData(New Galnelio.Kontakt.Kundendaten, l_Projekt, New List(Of Galnelio.Artikel.Artikel), l_Liste, New Dictionary(Of String, String), 6D, 950D)
+        Dim l_Datei As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "test20_" & Guid.NewGuid().ToString("N") & ".xml")
+
+        Assert.True(New Galnelio.Serialisation().startSerialize(Of Galnelio.ERP.OrderData)(l_Datei, l_Auftrag))
+
+        Dim l_Order As System.Xml.Linq.XElement = System.Xml.Linq.XDocument.Load(l_Datei).Root.Element("order")
+        Assert.Equal("42", l_Order.Element("no").Value)
+        Assert.Equal("Haus Süd", l_Order.Element("commission").Value)
+        Assert.Equal(Date.Today.ToString("yyyy-MM-dd"), l_Order.Element("deliveryDate").Value)
+        Dim l_Saetze = l_Order.Element("positions").Elements("position").ToList()
+        Assert.Equal({"20 Stk", "25 m", "1 Stk"}, l_Saetze.Select(Function(p_Satz) p_Satz.Element("quantity").Element("amount").Value & " " & p_Satz.Element("quantity").Element("unit").Value).ToArray())
+        Assert.Equal("Modul 300 W", l_Saetze(0).Element("article").Element("description").Element("name").Value)
+        Assert.Null(l_Saetze(2).Element("article"))
+        Assert.Equal("150", l_Saetze(2).Element("textPosition").Element("price").Value)
+        Assert.Equal("Montage", l_Saetze(2).Element("textPosition").Element("name").Value)
+    End Sub
+
 End Class
