@@ -83,7 +83,7 @@ Namespace PVscout.Dachzeichnung
                     m_SonnenEinfallwinkel_grad = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadString(), 0)
 
                 Case "Stahlqualitaet" 'Version 3beta4
-                    m_Stahlqualitaet = Nz(p_reader.ReadString(), "")
+                    m_Stahlqualitaet = Nz(p_reader.ReadElementString(), "")
 
                 Case "WarInUserDachzeichnung"
                     m_WarInUserDachzeichnung = CBool(Nz(p_reader.ReadString(), ""))
