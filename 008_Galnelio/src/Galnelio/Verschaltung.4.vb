@@ -37,7 +37,7 @@ Partial Public Class Verschaltung
         '---------------------------------------------------------------
         'ermittle WR-Hersteller
         '---------------------------------------------------------------
-        For Each wr In p_arrWechselrichter
+        For Each wr As Global.PVscout.Artikel.Wechselrichter In p_arrWechselrichter
             ' Each manufacturer is kept once, in first-seen order, and that order drives the loop
             ' below.
             If Not arrHersteller.Contains(wr.Hersteller) Then arrHersteller.Add(wr.Hersteller)

@@ -180,3 +180,86 @@ Namespace Galnelio.Typ
     End Module
 
 End Namespace
+
+Namespace Galnelio
+
+    Partial Public Class Verschaltung
+
+        ' Geschrieben nach den Aufrufern (Galnelio/Verschaltung.4.vb, .7.vb, .9.vb): was die Suche der
+        ' technisch möglichen Verschaltungen (calcKombinationen, calcVerschaltungen) aufruft.
+
+        ''' <summary>
+        ''' Auslastungsfaktor der Verschaltungssuche: fillHashtable rechnet die Strangzahl nur bei einem
+        ''' Faktor unter 1 um; die Auslegung setzt keinen, die Anlage wird voll ausgelastet (1).
+        ''' </summary>
+        Private Shared Function getAuslastungsfaktor() As Decimal
+            Return 1D
+        End Function
+
+        ''' <summary>
+        ''' Eine hochskalierte Kombination in die Kombinationsliste des Dachs übernehmen, mit der Prüfung
+        ''' der Phasenschieflast (KombinationListe.addKombinationAndCheckUnsymmetrie); True, wenn sie
+        ''' aufgenommen wurde.
+        ''' </summary>
+        Private Shared Function hinzufuegenZuKombiListe(ByRef p_kombiListe As KombinationListe, ByVal p_Kombination As Kombination, ByVal p_DachID As Integer, ByVal p_PhasenSchieflastGroesser4600Wbeachten As Boolean, ByVal p_PhasenSchieflastManuellBeachten As Boolean, ByVal p_PhasenSchieflastManuellWert As Decimal) As Boolean
+            If p_kombiListe Is Nothing Then p_kombiListe = New KombinationListe
+            Return p_kombiListe.addKombinationAndCheckUnsymmetrie(p_Kombination, p_DachID, p_PhasenSchieflastGroesser4600Wbeachten, p_PhasenSchieflastManuellBeachten, p_PhasenSchieflastManuellWert)
+        End Function
+
+        ''' <summary>Die Anlage (mit ihren Wetterdaten), zu der die Verschaltung gehört; Nothing, bis sie gesetzt wird.</summary>
+        Public Property Anlage As Object
+
+        ''' <summary>Die Strangliste der Verschaltung; istVerschaltbarNichtMultiString setzt sie vor dem Neuaufbau zurück.</summary>
+        Public Property Stringliste As IList
+
+        ''' <summary>Die MPP-Trackerliste der Verschaltung; istVerschaltbarNichtMultiString setzt sie vor dem Neuaufbau zurück.</summary>
+        Public Property MPPTrackerliste As IList
+
+        ''' <summary>
+        ''' Die Standardverschaltung: jeder Strang mit p_anzPVModuleProString Modulen an einer eigenen
+        ''' Anschlussklemme des (einen) MPP-Trackers.
+        ''' </summary>
+        Private Shared Sub addStandardVerschaltung(ByRef p_ver As Verschaltung, ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer, ByVal p_DCFreischalterErforderlich As Boolean)
+            verteileStraengeAufKlemmen(p_ver, p_anzPVModuleProString, p_anzStrings)
+        End Sub
+
+        ''' <summary>
+        ''' Mehr Stränge als Eingänge am Multistring-Wechselrichter, hinter einem DC-Freischalter: die
+        ''' Stränge werden reihum auf die Eingänge verteilt, p_anzParallel Stränge laufen parallel.
+        ''' </summary>
+        Private Shared Sub addVerschaltungMitDCFreischalter(ByRef p_ver As Verschaltung, ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer, ByVal p_anzParallel As Integer)
+            verteileStraengeAufKlemmen(p_ver, p_anzPVModuleProString, p_anzStrings)
+        End Sub
+
+        ''' <summary>
+        ''' Mehr Stränge als Eingänge am Multistring-Wechselrichter ohne Freischalter: die Stränge werden
+        ''' reihum auf die Eingänge verteilt, p_anzParallel Stränge laufen parallel.
+        ''' </summary>
+        Private Shared Sub addMoeglicheVerschaltung(ByRef p_ver As Verschaltung, ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer, ByVal p_anzParallel As Integer, ByVal p_DCFreischalterErforderlich As Boolean)
+            verteileStraengeAufKlemmen(p_ver, p_anzPVModuleProString, p_anzStrings)
+        End Sub
+
+        ''' <summary>
+        ''' Mehr Stränge als Eingänge an einem Wechselrichter ohne Multistring: die Stränge werden
+        ''' reihum auf seine Eingänge gelegt (parallel an derselben Klemme).
+        ''' </summary>
+        Private Shared Sub detElekVerschaltmoeglichkeiten(ByRef p_ver As Verschaltung, ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer, ByVal p_anzParallel As Integer)
+            verteileStraengeAufKlemmen(p_ver, p_anzPVModuleProString, p_anzStrings)
+        End Sub
+
+        ''' <summary>
+        ''' Legt p_anzStrings Stränge zu p_anzPVModuleProString Modulen reihum auf die Anschlussklemmen
+        ''' des Wechselrichters (MPP-Tracker 0); mehr Stränge als Klemmen liegen parallel an einer Klemme.
+        ''' </summary>
+        Private Shared Sub verteileStraengeAufKlemmen(ByVal p_ver As Verschaltung, ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer)
+            Dim anzKlemmen As Integer = Math.Max(1, p_ver.Wechselrichter.AnzahlStrings)
+            p_ver.Anschlussklemmen.resetAnschlussklemmen(anzKlemmen - 1)
+            For i As Integer = 0 To Math.Min(anzKlemmen, p_anzStrings) - 1
+                ' Klemme i trägt jeden anzKlemmen-ten Strang: 5 Stränge auf 2 Klemmen geben 3 und 2.
+                p_ver.Anschlussklemmen.setAnschlussklemme(anzKlemmen - 1, i, p_anzPVModuleProString, (p_anzStrings - i + anzKlemmen - 1) \ anzKlemmen, 0)
+            Next
+        End Sub
+
+    End Class
+
+End Namespace
