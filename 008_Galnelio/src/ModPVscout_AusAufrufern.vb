@@ -197,11 +197,33 @@ Partial Public Module ModPVscout
         Return getYSteckerDatabase().ConvertAll(Of IVerbindung)(Function(v) DirectCast(CObj(v), IVerbindung))
     End Function
 
-    ' Written from its callers: the combinations the multi-roof design search finds for the hand-over
-    ' parameters. That search has no source here and would outgrow its callers: this plainest working form
-    ' finds none (an empty list), which the callers treat as "no combination found".
+    ' Written from its callers: the combinations the design search finds for the hand-over parameters. The
+    ' multi-roof search has no source here; each roof (DachInfo) goes through the program's own search of
+    ' technically sensible combinations (Galnelio.Verschaltung.calcKombinationen: strings per MPP tracker,
+    ' voltage and current limits at the design temperatures, sizing ratio), and its combinations come into
+    ' the design's list with that roof's tilt and orientation (Kombination.KonvertToDataList).
     Private Function getKombinationen(ByVal p_Parameter As Object) As Galnelio.Auslegung.Kombination.DataList
-        Return New Galnelio.Auslegung.Kombination.DataList
+        Dim ergebnis As New Galnelio.Auslegung.Kombination.DataList
+        Dim parameter As MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen = CType(p_Parameter, MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen)
+        If parameter Is Nothing OrElse parameter.m_ListeDachInfo Is Nothing OrElse parameter.m_Wechselrichter Is Nothing Then Return ergebnis
+        Dim listeWR As New List(Of PVscout.Artikel.Wechselrichter)
+        For Each wr As IWechselrichter In parameter.m_Wechselrichter
+            If TypeOf wr Is PVscout.Artikel.Wechselrichter Then listeWR.Add(DirectCast(wr, PVscout.Artikel.Wechselrichter))
+        Next
+        Dim cosPhi As Decimal = 1D
+        If g_projekt IsNot Nothing AndAlso g_projekt.FilterWechselrichter IsNot Nothing Then cosPhi = g_projekt.FilterWechselrichter.Leistungsfaktor_CosPhi
+        For Each dach As MehrereDaecher.UebergabeParameter.DachInfo In parameter.m_ListeDachInfo
+            Dim liste As Galnelio.KombinationListe = Galnelio.Verschaltung.calcKombinationen(dach.AnzahlModule, CType(dach.IPVModul, Galnelio.Artikel.PVModul), listeWR, Nothing, Nothing, dach.Neigung, dach.Ausrichtung,
+                                                                                    CDec(parameter.m_minLeistungsverhaeltinss_prozent), CDec(parameter.m_maxLeistungsverhaeltinss_prozent),
+                                                                                    CDec(parameter.m_minTemperatur_gradFuerLeerlauf), CDec(parameter.m_maxTemperatur_grad), 230D,
+                                                                                    parameter.m_DCFreischaterVerwenden, parameter.m_SymmetrischeEinspeisungErforderlich, dach.DachID,
+                                                                                    Not parameter.m_PhasenSchieflastACseitigignorieren, False, CDec(parameter.m_MaximaleSchwelleACSchieflast_kVA), cosPhi, CDec(parameter.m_Einstrahlung_W_pro_qm))
+            If liste Is Nothing OrElse liste.getKombinationen(dach.DachID) Is Nothing Then Continue For
+            For Each kombi As Galnelio.Kombination In liste.getKombinationen(dach.DachID)
+                ergebnis.Add(kombi.KonvertToDataList(dach.Neigung, dach.Ausrichtung))
+            Next
+        Next
+        Return ergebnis
     End Function
 
     ' Written from its callers: the project's DC optimizer setting, as its inverter filter holds it.

@@ -60,7 +60,7 @@ Partial Public Class Verschaltung : Implements System.Xml.Serialization.IXmlSeri
 
             .PVModul = Me.PVModul
 
-            .Wechselrichter = New Artikel.Wechselrichter
+            .Wechselrichter = New Global.PVscout.Artikel.Wechselrichter
             .Wechselrichter = Me.Wechselrichter
 
             'Jeden Tracker durchgehen

@@ -120,9 +120,9 @@ Partial Public Class Verschaltung
     End Function
 
     ''' <summary>
-    ''' Fills one slot table keyed "position_strings", where strings is InitialStrings times 3 under
-    ''' symmetric feed-in, else times 1. For example, position 2 with 4 strings and symmetric
-    ''' feed-in gives "2_12". p_htab is ByRef so a Nothing table is created here and handed back.
+    ''' Fills one slot table keyed "position-modules", where modules is InitialStrings times 3 under
+    ''' symmetric feed-in, else times 1. For example, position 2 with 4 modules and symmetric
+    ''' feed-in gives "2-12". p_htab is ByRef so a Nothing table is created here and handed back.
     ''' </summary>
     Private Shared Sub fillHashtable(ByVal p_SymmetrischeEinspeisungErforderlich As Boolean, _
                                      ByVal p_position As Integer, ByVal p_MaxPosition As Integer,
@@ -138,22 +138,22 @@ Partial Public Class Verschaltung
         If p_ver.PVModul.Leistung_Wp > 0 AndAlso getAuslastungsfaktor() < 1 Then
             p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
         End If
-        If Not p_htab.ContainsKey(p_position.ToString() & "_" & (p_ver.InitialStrings * faktor).ToString) Then
+        If Not p_htab.ContainsKey(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString) Then
             If p_ver.PVModul.Leistung_Wp > 0 AndAlso getAuslastungsfaktor() < 1 Then
                 p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
             End If
-            p_htab.Add(p_position.ToString() & "_" & (p_ver.InitialStrings * faktor).ToString, p_ver.Copy)
+            p_htab.Add(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString, p_ver.Copy)
         Else
             ' On a key clash the wiring with the higher PpvStc/PdcMax ratio keeps the slot, and
             ' the one it replaces is pushed on to position + 1.
-            If CType(p_htab(p_position.ToString() & "_" & (p_ver.InitialStrings * faktor).ToString), Verschaltung).calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) < p_ver.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) Then
+            If CType(p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString), Verschaltung).calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) < p_ver.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) Then
                 If p_position < p_MaxPosition Then
-                    fillHashtable(p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, CType(p_htab(p_position.ToString() & "_" & (p_ver.InitialStrings * faktor).ToString), Verschaltung))
+                    fillHashtable(p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, CType(p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString), Verschaltung))
                 End If
                 If p_ver.PVModul.Leistung_Wp > 0 AndAlso getAuslastungsfaktor() < 1 Then
                     p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
                 End If
-                p_htab(p_position.ToString() & "_" & (p_ver.InitialStrings * faktor).ToString) = p_ver.Copy
+                p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString) = p_ver.Copy
             Else
                 ' The losing candidate tries the next position; at p_MaxPosition it is dropped, so
                 ' the recursion always ends.

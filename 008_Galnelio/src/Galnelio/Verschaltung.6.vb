@@ -166,13 +166,13 @@ Partial Public Class Verschaltung
             Return Nothing
         End If
 
-        ' Every entry is set to the tracker count, so three trackers give {3,3,3}. Callers use
-        ' each entry as the number of terminal slots on that tracker.
+        ' Each entry is that tracker's number of terminals, e.g. two trackers with 2 and 1 give
+        ' {2,1}. Callers use each entry as the number of terminal slots on that tracker.
         ReDim temparr(DirectCast(p_Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count - 1)
 
         j = DirectCast(p_Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count - 1
         For i = 0 To j
-            temparr(i) = DirectCast(p_Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count
+            temparr(i) = DirectCast(p_Wechselrichter, Galnelio.Artikel.Wechselrichter).getAnzahlAnschlussklemmen(i)
         Next
         getAnschlussklemmenProMPPTVerteilung = temparr
     End Function

@@ -76,14 +76,14 @@ Partial Public Class Verschaltung
     Private m_InitialStrings As Double = -1
 
     ''' <summary>
-    ''' Die Stränge, mit denen die Verschaltung in die Tabelle der Auslegung geht; ungesetzt die
-    ''' angeschlossenen Stränge.
+    ''' Die Module, mit denen die Verschaltung in die Tabelle der Auslegung geht (ihr Schlüssel
+    ''' Position-Modulanzahl); ungesetzt die angeschlossenen Module.
     ''' </summary>
     Public Property InitialStrings As Double
         Get
             If m_InitialStrings < 0 Then
                 If m_arrAnschlussklemmen Is Nothing Then Return 0
-                Return m_arrAnschlussklemmen.getAnzahlStraenge()
+                Return m_arrAnschlussklemmen.getGesamtmodulanzahl()
             End If
             Return m_InitialStrings
         End Get

@@ -101,6 +101,10 @@ Partial Public Module ModPVscout
 		p_Parameter_Kombinationen.m_MultiThreadHochskallieren = True
 		p_Parameter_Kombinationen.m_MaxAnazahlSchleifendurchlaeufe = 70000
 		p_Parameter_Kombinationen.m_MaxAnzahlErgebnisseProFunktion = 50
+		p_Parameter_Kombinationen.m_Einstrahlung_W_pro_qm = 1000
+		p_Parameter_Kombinationen.m_minTemperatur_gradFuerLeerlauf = CDbl(getMinTemperaturModulUoc_grad())
+		p_Parameter_Kombinationen.m_minTemperatur_gradFuerMpp = CDbl(getMinTemperaturModuluMpp_grad())
+		p_Parameter_Kombinationen.m_maxTemperatur_grad = CDbl(getMaxTemperaturModul_grad())
 
 		' Members from here on are resolved at run time through late binding. A name missing on
 		' the object raises an exception instead of failing to compile.

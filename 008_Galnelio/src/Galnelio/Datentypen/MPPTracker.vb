@@ -18,7 +18,6 @@ Namespace Galnelio.Datentypen
         Private m_UMppMinTeillast As Decimal
         Private m_UMppMaxTeillast As Decimal
         Private m_MaxAnzahlStrings As Integer
-        Private m_AnzahlStringsangeschlossen As Integer
         Private m_MaximaleEffizienzACDC As Decimal()
 
         Public Sub New()
@@ -120,12 +119,16 @@ Namespace Galnelio.Datentypen
             End Set
         End Property
 
+        ''' <summary>
+        ''' Die Stränge, die am Tracker angeschlossen werden: einer je Anschlussklemme (so legt die
+        ''' Verschaltung ihre Klemmen je Tracker an, Verschaltung.KonvertToVerschaltung liest sie so).
+        ''' </summary>
         Public Property AnzahlStringsangeschlossen As Integer Implements IMPPTracker.AnzahlStringsangeschlossen
             Get
-                Return m_AnzahlStringsangeschlossen
+                Return m_AnzahlAnschlussklemmen
             End Get
             Set(value As Integer)
-                m_AnzahlStringsangeschlossen = value
+                m_AnzahlAnschlussklemmen = value
             End Set
         End Property
 

@@ -1,0 +1,86 @@
+Imports Galnelio.Artikel
+Imports Galnelio.Auslegung
+Imports Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
+Imports Galnelio.Datentypen
+Imports Galnelio.Interface.Elektrik
+Imports Xunit
+
+''' <summary>
+''' Die Suche der Auslegung nach Wechselrichterkombinationen (ModPVscout.getKombinationen, wie
+''' calcKombination sie aus dem Auslegungs-Hintergrundprozess aufruft).
+''' </summary>
+Public Class WechselrichterAuslegungTest
+
+    Private Shared Function sucheKombinationen(ByVal p_Parameter As UebergabeParameter_getKombinationen) As Kombination.DataList
+        Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+        Return CType(suche.Invoke(Nothing, New Object() {p_Parameter}), Kombination.DataList)
+    End Function
+
+    ''' <summary>
+    ''' Ein Projekt mit einem Dach, darauf 20 Module (256 W, Uoc 40 V, Umpp 32 V, -0,12 V/K; Impp 8 A,
+    ''' +0,004 A/K), und ein Wechselrichter mit zwei MPP-Trackern zu je einer Klemme (UdcMax 600 V,
+    ''' MPP 200 bis 500 V, je 12 A, 4600 VA); Auslegungstemperaturen -10 °C und 70 °C,
+    ''' Leistungsverhältnis 80 bis 120 %. Von Hand: Uoc(-10) = 44,2 V, also höchstens 13 Module je
+    ''' Strang (574,6 V &lt;= 600 V); Umpp(70) = 26,6 V, also mindestens 8 (212,8 V &gt;= 200 V);
+    ''' Impp(70) = 8,18 A: ein Strang je 12-A-Tracker. 20 Module * 256 W = 5120 W, 5120 / 4600 = 111 %.
+    ''' Die Suche geht vom längsten Strang abwärts: 13 + 7 unterschreitet die 8, also ist 12 + 8 die
+    ''' gefundene Kombination: ein Wechselrichter, 12 Module an Tracker 1, 8 an Tracker 2.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_findet_die_technisch_sinnvolle_Kombination()
+        Dim modul As New PVModul()
+        modul.Pmpp_W = 256D
+        modul.Uoc_V = 40D
+        modul.Umpp_V = 32D
+        modul.Isc_A = 8.5D
+        modul.Impp_A = 8D
+        modul.TK_Uoc_VproK = -0.12D
+        modul.TK_Isc_AproK = 0.004D
+        modul.UmaxSystem_V = 1000D
+
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.Hersteller = "Hersteller"
+        wr.Artikelnummer = "WR-1"
+        wr.UdcMax_V = 600D
+        wr.UmppMin_V = 200D
+        wr.UmppMax_V = 500D
+        wr.PacNenn_VA = 4600D
+        wr.PacMax_VA = 4600D
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, 200D, 500D, 0D, 0D, Nothing))
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, 200D, 500D, 0D, 0D, Nothing))
+
+        Dim parameter As New UebergabeParameter_getKombinationen()
+        parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul}}
+        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {wr}
+        parameter.m_MinLeistungsverhaeltnis_prozent = 80
+        parameter.m_MaxLeistungsverhaeltnis_prozent = 120
+        parameter.m_minTemperatur_gradFuerLeerlauf = -10
+        parameter.m_maxTemperatur_grad = 70
+        parameter.m_Einstrahlung_W_pro_qm = 1000
+
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Dim dach As New Global.PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.ID = 0
+            dach.PVModul = modul
+            dach.Ausrichtung_grad = 180
+            dach.DachNeigung_grad = 30
+            Dim daecher As New DaecherListe()
+            daecher.Add(dach)
+            ModPVscout.g_projekt.Daecherliste = daecher
+
+            Dim kombinationen As Kombination.DataList = sucheKombinationen(parameter)
+
+            Dim kombi As Kombination.Data = Assert.Single(kombinationen.getKombinationen())
+            Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
+            Assert.Equal("WR-1", verschaltung.Wechselrichter.Artikelnummer)
+            Assert.Equal(12, verschaltung.getAnzahlModuleAnMPPT(0))
+            Assert.Equal(8, verschaltung.getAnzahlModuleAnMPPT(1))
+            Assert.Equal(5120D, verschaltung.getGesamtPVLeistung_W())
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
+End Class
