@@ -1,0 +1,28 @@
+Imports Xunit
+
+Public Class StartTest
+
+    ''' <summary>
+    ''' Der Start (Sub Main) liest die Einstellungen, zeigt den Startbildschirm mit seinen
+    ''' Startschritten und der Lizenzprüfung und zeigt dann das Hauptfenster; das Programm läuft,
+    ''' bis das Hauptfenster geschlossen wird.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_zeigt_das_Hauptfenster_und_endet_mit_ihm()
+        Dim gezeigt As Boolean = False
+        Dim schliessen As EventHandler = Sub(sender, e)
+                                             If ModPVscout.g_dlgMain IsNot Nothing AndAlso ModPVscout.g_dlgMain.Visible AndAlso Not gezeigt Then
+                                                 gezeigt = True
+                                                 System.Windows.Forms.Application.Exit()
+                                             End If
+                                         End Sub
+        AddHandler System.Windows.Forms.Application.Idle, schliessen
+
+        ModPVscout.Main(New String() {})
+
+        RemoveHandler System.Windows.Forms.Application.Idle, schliessen
+        Assert.True(gezeigt)
+        Assert.True(ModPVscout.g_dlgMain.IsDisposed)
+    End Sub
+
+End Class
