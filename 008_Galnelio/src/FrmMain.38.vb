@@ -14,8 +14,8 @@ Partial Public Class FrmMain
         ' Only a close started by the user asks about the databases. Closes from Windows shutdown,
         ' Application.Exit or the task manager go ahead without a prompt.
         If (e.CloseReason = CloseReason.UserClosing) Then
-            If Not checkDatabaseReset() Then
-                ' A False result from checkDatabaseReset keeps the main window open.
+            If checkDatabaseReset() Then
+                ' A changed product database keeps the main window open.
                 e.Cancel = True
             End If
         End If

@@ -296,6 +296,7 @@ Partial Public Class FrmMain
         Dim einstellungen As FirmenEinstellungen = Nothing
 
         ModPVscout.HauptfensterEventsAnbinden(Me)
+        AddHandler Me.FormClosing, AddressOf HauptfensterSchliessen
 
         RaiseEvent initFirmenEinstellung(Me, EventArgs.Empty, einstellungen)
         m_FirmenEinstellungen = einstellungen

@@ -14,10 +14,13 @@ Public Class NavigationTest
     Public Sub Schritte_nennen_vorhandene_Gruppen()
         Dim modul As Type = GetType(ModPVscout)
         Dim feld As FieldInfo = modul.GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static)
-        If feld.GetValue(Nothing) Is Nothing Then
+        Dim vorher As Object = feld.GetValue(Nothing)
+        If vorher Is Nothing Then
             modul.GetMethod("buildNavigation", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         End If
         Dim liste As Hashtable = DirectCast(feld.GetValue(Nothing), Hashtable)
+        ' the start (initPanelMain) builds the table once: leave it as it was
+        feld.SetValue(Nothing, vorher)
 
         ' every MenuePunkt from Project (0) to Schnellauslegung (38) but the manual rewiring, which the
         ' design screen opens itself (the main window skips the empty entry): 39 - 1

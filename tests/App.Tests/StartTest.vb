@@ -13,7 +13,7 @@ Public Class StartTest
         Dim schliessen As EventHandler = Sub(sender, e)
                                              If ModPVscout.g_dlgMain IsNot Nothing AndAlso ModPVscout.g_dlgMain.Visible AndAlso Not gezeigt Then
                                                  gezeigt = True
-                                                 System.Windows.Forms.Application.Exit()
+                                                 ModPVscout.g_dlgMain.Close()
                                              End If
                                          End Sub
         AddHandler System.Windows.Forms.Application.Idle, schliessen

@@ -1315,6 +1315,8 @@ Public Class Settings
                     p_XmlWriter.WriteAttributeString("Value", names.Current.Value.ToString)
                 ElseIf names.Current.Value.GetType.IsEnum Then
                     p_XmlWriter.WriteAttributeString("Value", Helper.Enum.getEnumName(names.Current.Value.GetType(), CInt(names.Current.Value)))
+                ElseIf TypeOf names.Current.Value Is String Then
+                    p_XmlWriter.WriteAttributeString("Value", CStr(names.Current.Value))
                 Else
                     ' XmlConvert keeps numbers culture-invariant. A Boolean is written as "true"
                     ' or "false".
