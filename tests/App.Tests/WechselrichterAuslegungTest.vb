@@ -7,27 +7,30 @@ Imports Xunit
 
 ''' <summary>
 ''' Die Suche der Auslegung nach Wechselrichterkombinationen (ModPVscout.getKombinationen, wie
-''' calcKombination sie aus dem Auslegungs-Hintergrundprozess aufruft).
+''' calcKombination sie aus dem Auslegungs-Hintergrundprozess aufruft) für ein Projekt mit einem
+''' Dach, darauf 20 Module (256 W, Uoc 40 V, Umpp 32 V, -0,12 V/K; Impp 8 A, +0,004 A/K), bei den
+''' Auslegungstemperaturen -10 °C und 70 °C und einem Leistungsverhältnis von 80 bis 120 %.
 ''' </summary>
 Public Class WechselrichterAuslegungTest
 
-    Private Shared Function sucheKombinationen(ByVal p_Parameter As UebergabeParameter_getKombinationen) As Kombination.DataList
-        Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
-        Return CType(suche.Invoke(Nothing, New Object() {p_Parameter}), Kombination.DataList)
+    ''' <summary>
+    ''' Wechselrichter mit zwei MPP-Trackern zu je einer Klemme mit 12 A, 4600 VA.
+    ''' </summary>
+    Private Shared Function erzeugeWechselrichter(ByVal p_UdcMax_V As Decimal, ByVal p_UmppMin_V As Decimal) As Global.PVscout.Artikel.Wechselrichter
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.Hersteller = "Hersteller"
+        wr.Artikelnummer = "WR-1"
+        wr.UdcMax_V = p_UdcMax_V
+        wr.UmppMin_V = p_UmppMin_V
+        wr.UmppMax_V = 500D
+        wr.PacNenn_VA = 4600D
+        wr.PacMax_VA = 4600D
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, p_UmppMin_V, 500D, 0D, 0D, Nothing))
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, p_UmppMin_V, 500D, 0D, 0D, Nothing))
+        Return wr
     End Function
 
-    ''' <summary>
-    ''' Ein Projekt mit einem Dach, darauf 20 Module (256 W, Uoc 40 V, Umpp 32 V, -0,12 V/K; Impp 8 A,
-    ''' +0,004 A/K), und ein Wechselrichter mit zwei MPP-Trackern zu je einer Klemme (UdcMax 600 V,
-    ''' MPP 200 bis 500 V, je 12 A, 4600 VA); Auslegungstemperaturen -10 °C und 70 °C,
-    ''' Leistungsverhältnis 80 bis 120 %. Von Hand: Uoc(-10) = 44,2 V, also höchstens 13 Module je
-    ''' Strang (574,6 V &lt;= 600 V); Umpp(70) = 26,6 V, also mindestens 8 (212,8 V &gt;= 200 V);
-    ''' Impp(70) = 8,18 A: ein Strang je 12-A-Tracker. 20 Module * 256 W = 5120 W, 5120 / 4600 = 111 %.
-    ''' Die Suche geht vom längsten Strang abwärts: 13 + 7 unterschreitet die 8, also ist 12 + 8 die
-    ''' gefundene Kombination: ein Wechselrichter, 12 Module an Tracker 1, 8 an Tracker 2.
-    ''' </summary>
-    <Fact>
-    Public Sub Kombinationssuche_findet_die_technisch_sinnvolle_Kombination()
+    Private Shared Function sucheKombinationen(ByVal p_Wechselrichter As Global.PVscout.Artikel.Wechselrichter) As Kombination.DataList
         Dim modul As New PVModul()
         modul.Pmpp_W = 256D
         modul.Uoc_V = 40D
@@ -38,20 +41,9 @@ Public Class WechselrichterAuslegungTest
         modul.TK_Isc_AproK = 0.004D
         modul.UmaxSystem_V = 1000D
 
-        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
-        wr.Hersteller = "Hersteller"
-        wr.Artikelnummer = "WR-1"
-        wr.UdcMax_V = 600D
-        wr.UmppMin_V = 200D
-        wr.UmppMax_V = 500D
-        wr.PacNenn_VA = 4600D
-        wr.PacMax_VA = 4600D
-        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, 200D, 500D, 0D, 0D, Nothing))
-        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, 200D, 500D, 0D, 0D, Nothing))
-
         Dim parameter As New UebergabeParameter_getKombinationen()
         parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul}}
-        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {wr}
+        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {p_Wechselrichter}
         parameter.m_MinLeistungsverhaeltnis_prozent = 80
         parameter.m_MaxLeistungsverhaeltnis_prozent = 120
         parameter.m_minTemperatur_gradFuerLeerlauf = -10
@@ -70,17 +62,43 @@ Public Class WechselrichterAuslegungTest
             daecher.Add(dach)
             ModPVscout.g_projekt.Daecherliste = daecher
 
-            Dim kombinationen As Kombination.DataList = sucheKombinationen(parameter)
-
-            Dim kombi As Kombination.Data = Assert.Single(kombinationen.getKombinationen())
-            Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
-            Assert.Equal("WR-1", verschaltung.Wechselrichter.Artikelnummer)
-            Assert.Equal(12, verschaltung.getAnzahlModuleAnMPPT(0))
-            Assert.Equal(8, verschaltung.getAnzahlModuleAnMPPT(1))
-            Assert.Equal(5120D, verschaltung.getGesamtPVLeistung_W())
+            Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+            Return CType(suche.Invoke(Nothing, New Object() {parameter}), Kombination.DataList)
         Finally
             ModPVscout.g_projekt = vorher
         End Try
+    End Function
+
+    ''' <summary>
+    ''' UdcMax 600 V, MPP ab 200 V. Von Hand: Uoc(-10) = 44,2 V, also höchstens 13 Module je Strang
+    ''' (574,6 V &lt;= 600 V); Umpp(70) = 26,6 V, also mindestens 8 (212,8 V &gt;= 200 V); Impp(70) =
+    ''' 8,18 A: ein Strang je 12-A-Tracker. 20 * 256 W = 5120 W, 5120 / 4600 = 111 %. Die Suche geht vom
+    ''' längsten Strang abwärts: 13 + 7 unterschreitet die 8, also ist 12 + 8 die gefundene Kombination:
+    ''' ein Wechselrichter, 12 Module an Tracker 1, 8 an Tracker 2.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_findet_die_technisch_sinnvolle_Kombination()
+        Dim kombinationen As Kombination.DataList = sucheKombinationen(erzeugeWechselrichter(600D, 200D))
+
+        Dim kombi As Kombination.Data = Assert.Single(kombinationen.getKombinationen())
+        Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
+        Assert.Equal("WR-1", verschaltung.Wechselrichter.Artikelnummer)
+        Assert.Equal(12, verschaltung.getAnzahlModuleAnMPPT(0))
+        Assert.Equal(8, verschaltung.getAnzahlModuleAnMPPT(1))
+        Assert.Equal(5120D, verschaltung.getGesamtPVLeistung_W())
+    End Sub
+
+    ''' <summary>
+    ''' Grenzen, die jede Aufteilung der 20 Module auf die zwei Stränge bricht, geben keine Kombination.
+    ''' Kälteste Temperatur: UdcMax 400 V erlaubt höchstens 9 Module (9 * 44,2 = 397,8 V; 10 geben
+    ''' 442 V), 9 + 9 = 18 &lt; 20. Heißeste Temperatur: MPP ab 280 V verlangt mindestens 11 Module
+    ''' (10 * 26,6 = 266 V &lt; 280 V), 11 + 11 = 22 &gt; 20. Zwei Wechselrichter zu je 10 Modulen (2560 W,
+    ''' 56 % von 4600 VA) unterschreiten die 80 %.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_verwirft_Strangspannung_ueber_und_unter_den_Grenzen()
+        Assert.Empty(sucheKombinationen(erzeugeWechselrichter(400D, 200D)).getKombinationen())
+        Assert.Empty(sucheKombinationen(erzeugeWechselrichter(600D, 280D)).getKombinationen())
     End Sub
 
 End Class
