@@ -101,4 +101,30 @@ Public Class WechselrichterAuslegungTest
         Assert.Empty(sucheKombinationen(erzeugeWechselrichter(600D, 280D)).getKombinationen())
     End Sub
 
+    ''' <summary>
+    ''' Ein Wechselrichter mit einem MPP-Tracker und zwei Klemmen (24 A, DC-Nennleistung 4800 W) geht
+    ''' durch die Suche für einen Tracker (VerschaltungAufEinenMPP). Von Hand: höchstens 13 Module je
+    ''' Strang (wie oben); Impp(70) = 8,18 A, zwei Stränge 16,36 A &lt;= 24 A; Leistungsband 80 bis
+    ''' 120 % von 4800 W = 3840 bis 5760 W. 20 Module gehen nur als 2 Stränge zu 10 (5120 W); ein
+    ''' einzelner Strang (höchstens 13 * 256 = 3328 W) liegt unter dem Band.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_mit_einem_Tracker_legt_zwei_gleiche_Straenge_an()
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.Hersteller = "Hersteller"
+        wr.Artikelnummer = "WR-2"
+        wr.UdcMax_V = 600D
+        wr.UmppMin_V = 200D
+        wr.UmppMax_V = 500D
+        wr.PacNenn_VA = 4600D
+        wr.PacMax_VA = 4600D
+        wr.PdcNenn_W = 4800D
+        wr.ListMPPTracker.Add(New MPPTracker(2, 24D, 6000D, 30D, 200D, 500D, 0D, 0D, Nothing))
+
+        Dim kombi As Kombination.Data = Assert.Single(sucheKombinationen(wr).getKombinationen())
+        Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
+        Assert.Equal(2, verschaltung.getStringsAmMPPT(0))
+        Assert.Equal(10, verschaltung.getModuleProStringAmMPPT(0))
+    End Sub
+
 End Class

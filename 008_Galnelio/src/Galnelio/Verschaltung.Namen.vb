@@ -66,10 +66,16 @@ Partial Public Class Verschaltung
 
     ' Die Stufen und Werte unter den Namen, unter denen Auslegung, Ausdruck und Kombination sie lesen.
 
-    ''' <summary>Die Verschaltung, wie sie gerade steht (die Tabelle der Auslegung nimmt eine Kopie davon).</summary>
+    ''' <summary>
+    ''' Die Verschaltung, wie sie gerade steht, für die Tabelle der Auslegung: mit eigenen
+    ''' Anschlussklemmen, denn die Suche (VerschaltungAufEinenMPP) setzt die Klemmen danach für den
+    ''' nächsten Versuch zurück, und Copy teilt die Klemmenliste.
+    ''' </summary>
     Public ReadOnly Property Debuginfo As Verschaltung
         Get
-            Return Me
+            Dim stand As Verschaltung = Me.Copy()
+            If m_arrAnschlussklemmen IsNot Nothing Then stand.ArrAnschlussklemmen = m_arrAnschlussklemmen.Copy()
+            Return stand
         End Get
     End Property
 
