@@ -512,6 +512,16 @@ ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of 
     End Function
 
     ''' <summary>
+    ''' Kopie eines Logos mit dessen Auflösung: New Bitmap(Bild) gibt ihr unter Mono 0 dpi, und die
+    ''' Größen in mm unten teilen durch die Auflösung.
+    ''' </summary>
+    Private Shared Function kopiereLogo(ByVal p_Bild As Image) As Bitmap
+        Dim l_Kopie As New Bitmap(p_Bild)
+        l_Kopie.SetResolution(p_Bild.HorizontalResolution, p_Bild.VerticalResolution)
+        Return l_Kopie
+    End Function
+
+    ''' <summary>
     ''' Draws the resource logo right-aligned in the box and returns its drawn height.
     ''' </summary>
     Private Function doPrintHeaderAlbevex(ByVal p_rectTexte As RectangleF, ByVal p_UseOffset As Boolean) As Single
@@ -531,7 +541,7 @@ ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of 
 
         hoehe = 0
 
-        albevexImage = New Bitmap(My.Resources.AlbevexDruckLogo)
+        albevexImage = kopiereLogo(My.Resources.AlbevexDruckLogo)
 
         'Grafik Breite und Höhe in mm
         orgBreite = albevexImage.Width / (albevexImage.VerticalResolution / 25.4F)
@@ -542,7 +552,7 @@ ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of 
         newWidth = 0
 
         If p_UseOffset AndAlso ProjectPVscout.Anwenderdaten IsNot Nothing AndAlso ProjectPVscout.Anwenderdaten.Logo IsNot Nothing Then
-            albevexImage2 = New Bitmap(ProjectPVscout.Anwenderdaten.Logo)
+            albevexImage2 = kopiereLogo(ProjectPVscout.Anwenderdaten.Logo)
             logoBreite = albevexImage2.Width / (albevexImage2.VerticalResolution / 25.4F)
             logoHoehe = albevexImage2.Height / (albevexImage2.HorizontalResolution / 25.4F)
             newScalingx = Math.Min(p_rectTexte.Width / logoBreite, p_rectTexte.Height / logoHoehe)
@@ -597,7 +607,7 @@ ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of 
         ' banner.
         If ProjectPVscout.Anwenderdaten IsNot Nothing AndAlso ProjectPVscout.Anwenderdaten.Logo IsNot Nothing AndAlso Not p_ForceBanner Then
 
-            logoAnwenderdatenAsBitmap = New Bitmap(ProjectPVscout.Anwenderdaten.Logo)
+            logoAnwenderdatenAsBitmap = kopiereLogo(ProjectPVscout.Anwenderdaten.Logo)
 
             anwDatenWidthSameAsScreen = logoAnwenderdatenAsBitmap.Width / (logoAnwenderdatenAsBitmap.VerticalResolution / 25.4F)
             anwdatenHeightSameAsScreen = logoAnwenderdatenAsBitmap.Height / (logoAnwenderdatenAsBitmap.HorizontalResolution / 25.4F)
@@ -626,11 +636,11 @@ ByVal p_Project As Global.Projekt, Optional ByVal p_DictAnzahl As Dictionary(Of 
             If ModStyleVerwaltung.PVscout20DruckDesign() Then
 
                 logoAsBitmap = Nothing
-                logoAsBitmap_Middle = New Bitmap(My.Resources.DefaultDruckHeaderMiddle)
-                logoAsBitmap_Right = New Bitmap(My.Resources.DefaultDruckHeaderRight)
-                logoAsBitmap = New Bitmap(My.Resources.DefaultDruckHeaderLeft_LANDANEX)
-                logoAsBitmap_Middle = New Bitmap(My.Resources.DefaultDruckHeaderMiddle_LANDANEX)
-                logoAsBitmap_Right = New Bitmap(My.Resources.DefaultDruckHeaderRight_LANDANEX)
+                logoAsBitmap_Middle = kopiereLogo(My.Resources.DefaultDruckHeaderMiddle)
+                logoAsBitmap_Right = kopiereLogo(My.Resources.DefaultDruckHeaderRight)
+                logoAsBitmap = kopiereLogo(My.Resources.DefaultDruckHeaderLeft_LANDANEX)
+                logoAsBitmap_Middle = kopiereLogo(My.Resources.DefaultDruckHeaderMiddle_LANDANEX)
+                logoAsBitmap_Right = kopiereLogo(My.Resources.DefaultDruckHeaderRight_LANDANEX)
 
                 logoWidthLeft = logoAsBitmap.Width / (logoAsBitmap.VerticalResolution / 25.4F)
                 logoHeightLeft = logoAsBitmap.Height / (logoAsBitmap.HorizontalResolution / 25.4F)

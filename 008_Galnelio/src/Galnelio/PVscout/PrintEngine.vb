@@ -273,15 +273,15 @@ Namespace Galnelio.PVscout
 
       ' Builds the product name, a separator, then the version, followed by page, page in range
       ' and page count.
-      Information = Application.ProductName & Chr(1120) & Application.ProductVersion.ToString
+      Information = Application.ProductName & ChrW(1120) & Application.ProductVersion.ToString
 
       ReDim oTexts(6)
       oTexts(0) = Information  'version und anwendername
-      oTexts(1) = Chr(1120)
+      oTexts(1) = ChrW(1120)
       oTexts(2) = m_currentPage.ToString 'seitennummer
-      oTexts(3) = Chr(362)
+      oTexts(3) = ChrW(362)
       oTexts(4) = m_currentPageInRange.ToString 'seiten nummer im print range
-      oTexts(5) = Chr(362)
+      oTexts(5) = ChrW(362)
       oTexts(6) = m_countPages.ToString 'seitenanzahl
 
       Information = String.Concat(oTexts)
@@ -290,7 +290,7 @@ Namespace Galnelio.PVscout
       ' otherwise the default is replaced.
       If Not String.IsNullOrEmpty(p_strInformation) Then
         If p_add Then
-          Information = Information & Chr(1120) & p_strInformation
+          Information = Information & ChrW(1120) & p_strInformation
         Else
           Information = p_strInformation
         End If
@@ -869,7 +869,7 @@ Namespace Galnelio.PVscout
         alignList = Alignment.oben_links
         ' With a third text, value and third text are joined by the separator character into one
         ' string.
-        Me.doPrintText(p_ZweiterText & Chr(1120) & p_DritterText, m_FontInfoblock, r_rect_Wert, alignList)
+        Me.doPrintText(p_ZweiterText & ChrW(1120) & p_DritterText, m_FontInfoblock, r_rect_Wert, alignList)
       Else
         If PVscout20DruckDesign() Then
           alignList = Alignment.oben_links
@@ -958,7 +958,7 @@ Namespace Galnelio.PVscout
 
       If Not String.IsNullOrEmpty(p_DritterText) Then
         alignList = Alignment.oben_links
-        Me.doPrintText(p_ZweiterText & Chr(1120) & p_DritterText, m_FontInfoblock, r_rect_Wert, alignList)
+        Me.doPrintText(p_ZweiterText & ChrW(1120) & p_DritterText, m_FontInfoblock, r_rect_Wert, alignList)
       Else
         If PVscout20DruckDesign() Then
           alignList = Alignment.oben_links
@@ -1065,20 +1065,20 @@ Namespace Galnelio.PVscout
       FooterSize = p_footerSize
 
       ' The guards keep repeated calls from adding the same marker key twice.
-      If Not formatStartFlagList.ContainsKey(Chr(16396)) Then
-        formatStartFlagList.Add(Chr(16396), FontStyle.Bold)
+      If Not formatStartFlagList.ContainsKey(ChrW(16396)) Then
+        formatStartFlagList.Add(ChrW(16396), FontStyle.Bold)
       End If
-      If Not formatEndFlagList.ContainsKey(Chr(16406)) Then
-        formatEndFlagList.Add(Chr(16406), FontStyle.Bold)
+      If Not formatEndFlagList.ContainsKey(ChrW(16406)) Then
+        formatEndFlagList.Add(ChrW(16406), FontStyle.Bold)
       End If
 
       formatierungAktiv = p_enableFormating
       posY = p_y
 
       ' Line height comes from one character measured with unlimited width, plus p_linespace.
-      size = MeasureString(Chr(16418), p_font, 9999999.0F)
+      size = MeasureString(ChrW(16418), p_font, 9999999.0F)
       rect = New RectangleF(p_x, p_y, 9999999.0F, size.Height)
-      size = MeasureString(Chr(16418), p_font, 9999999.0F)
+      size = MeasureString(ChrW(16418), p_font, 9999999.0F)
       zeilenHoehe = size.Height + p_linespace
 
       ' Only LF separates paragraphs, so with CRLF input each paragraph keeps its trailing CR.
@@ -1218,7 +1218,7 @@ Namespace Galnelio.PVscout
                 line = line.Substring(1, line.Length - 1)
               Loop
 
-              line = line & Chr(1120)
+              line = line & ChrW(1120)
 
               If posY >= p_printingArea.Bottom - FooterSize Then
                 If iZeile < UBound(arrayZeilen) Then
@@ -1229,7 +1229,7 @@ Namespace Galnelio.PVscout
               End If
             End If
           Else
-            line = line & arrayWoerter(iWort) & Chr(1120)
+            line = line & arrayWoerter(iWort) & ChrW(1120)
           End If
 
           If posY >= p_printingArea.Bottom - FooterSize Then
@@ -1273,7 +1273,7 @@ Namespace Galnelio.PVscout
             If wortWarFlag Then
               wortWarFlag = False
             Else
-              textBlock = textBlock & arrayLetzteZeile(iLetzte) & Chr(1120)
+              textBlock = textBlock & arrayLetzteZeile(iLetzte) & ChrW(1120)
             End If
           Next
 
