@@ -12,7 +12,7 @@ Partial Public Class FrmModulverteiler : Inherits FrmDatabase
 	Private Sub fillComboboxen()
 		Me.CmBxAnschlussType.Items.Clear()
 		'Enum Anschluss
-		For Each definition As Galnelio.Typ.Anschluss In CType(System.Enum.GetValues(GetType(Galnelio.Typ.Anschluss)), Galnelio.Typ.Anschluss())
+		For Each definition As Galnelio.Typ.Anschluss In Galnelio.Typ.Anschluss.getItems()
 			Me.CmBxAnschlussType.Items.Add(definition)
 		Next
 

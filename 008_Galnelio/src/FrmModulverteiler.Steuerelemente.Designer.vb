@@ -73,9 +73,62 @@
         Me.LstVwOverview = New Galnelio.Controls.ListView() With {.Name = "LstVwOverview", .Visible = False}
         Me.dgvArtikel = New System.Windows.Forms.DataGridView() With {.Name = "dgvArtikel", .Visible = False}
         Me.toolTextLabel = New Galnelio.Controls.LabelLanguage() With {.Name = "toolTextLabel", .Visible = False}
+        ' Die Steuerelemente, die FrmModulverteiler.Designer.vb deklariert, legt sonst niemand an und FrmModulverteiler.vb deklarieren, legt sonst niemand an (der Konstruktor liest sie).
+        Me.lvListeOverview = New Galnelio.Controls.ListView() With {.Name = "lvListeOverview"}
+        Me.comboDCAnschlussTyp = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboDCAnschlussTyp", .Visible = False}
+        Me.labDCAnschlusstyp = New Galnelio.Controls.LabelLanguage() With {.Name = "labDCAnschlusstyp", .Visible = False}
+        Me.tb_Hersteller = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Hersteller", .Visible = False}
+        Me.tb_ImaxGesamt_A = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ImaxGesamt_A", .Visible = False}
+        Me.tb_Beschreibung_EN = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_EN", .Visible = False}
+        Me.tb_Beschreibung_DE = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_DE", .Visible = False}
+        Me.tb_QuerschnittEingang_qmm = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_QuerschnittEingang_qmm", .Visible = False}
+        Me.tb_QuerschnittAusgang_qmm = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_QuerschnittAusgang_qmm", .Visible = False}
+        Me.tb_ImaxProStrang_A = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ImaxProStrang_A", .Visible = False}
+        Me.tb_ImaxProMesskanal_A = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_ImaxProMesskanal_A", .Visible = False}
+        Me.tb_StranganzahlMax = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_StranganzahlMax", .Visible = False}
+        Me.tb_Originalpreis_Euro = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Originalpreis_Euro", .Visible = False}
+        Me.tb_UdcMax_V = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_UdcMax_V", .Visible = False}
+        Me.tb_StromstaerkeStrangsicherung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_StromstaerkeStrangsicherung", .Visible = False}
+        Me.checkbox_Strangueberwachung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "checkbox_Strangueberwachung", .Visible = False}
+        Me.lab_Strangueberwachung = New Galnelio.Controls.LabelLanguage() With {.Name = "lab_Strangueberwachung", .Visible = False}
+        Me.checkbox_StrangSicherung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "checkbox_StrangSicherung", .Visible = False}
+        Me.lab_StrangSicherung = New Galnelio.Controls.LabelLanguage() With {.Name = "lab_StrangSicherung", .Visible = False}
+        Me.comboProduktGruppe = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboProduktGruppe", .Visible = False}
+        Me.labProduktGruppe = New Galnelio.Controls.LabelLanguage() With {.Name = "labProduktGruppe", .Visible = False}
+        Me.labModulRahmen = New Galnelio.Controls.LabelLanguage() With {.Name = "labModulRahmen", .Visible = False}
+        Me.comboRabattGruppe = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboRabattGruppe", .Visible = False}
+        Me.labRabattGruppe = New Galnelio.Controls.LabelLanguage() With {.Name = "labRabattGruppe", .Visible = False}
+        Me.buLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLoeschen"}
+        Me.buEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEdit"}
+        Me.buSave = New Galnelio.Controls.ButtonLanguage() With {.Name = "buSave"}
+        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy"}
+        Me.buExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buExport"}
+        Me.buImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buImport"}
+        Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport"}
+        Me.buEditNichtEigeneModul = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEditNichtEigeneModul"}
+        Me.lvListeCopy = New Galnelio.Controls.ListView() With {.Name = "lvListeCopy"}
+        Me.buCloseImportExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseImportExport"}
+        Me.buCloseOverview = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseOverview"}
+        Me.buCloseEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseEdit"}
+        Me.buDefaultModul = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDefaultModul"}
+        Me.buReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "buReset"}
+        Me.buCloseCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseCopy"}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.buEditNichtEigeneModul, Me.lvListeCopy, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultModul, Me.buReset, Me.buCloseCopy, Me.lvListeOverview, Me.comboDCAnschlussTyp, Me.labDCAnschlusstyp, Me.tb_Hersteller, Me.tb_ImaxGesamt_A, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_QuerschnittEingang_qmm, Me.tb_QuerschnittAusgang_qmm, Me.tb_ImaxProStrang_A, Me.tb_ImaxProMesskanal_A, Me.tb_StranganzahlMax, Me.tb_Originalpreis_Euro, Me.tb_UdcMax_V, Me.tb_StromstaerkeStrangsicherung, Me.checkbox_Strangueberwachung, Me.lab_Strangueberwachung, Me.checkbox_StrangSicherung, Me.lab_StrangSicherung, Me.comboProduktGruppe, Me.labProduktGruppe, Me.labModulRahmen, Me.comboRabattGruppe, Me.labRabattGruppe, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buCopy, Me.buExport, Me.buImport, Me.lvListeImportExport}
+            Me.Controls.Add(ctrl)
+        Next
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.lab_ModulName_extern, Me.lab_ModulNameBezeichnung_extern, Me.lab_ModulBezeichnung_extern, Me.tbTKStrom, Me.tbTKSpannung, Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.CmBxAnschlussType, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNeu, Me.buBearbeiten, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtUnterkonstruktion, Me.txtpreis, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.LstVwImportExport, Me.LstVwCopy, Me.LstVwOverview, Me.dgvArtikel, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
             Me.Controls.Add(ctrl)
         Next
+        ' Die Schaltflächen rufen ihre Handler (die Teile der Klasse nennen kein Handles).
+        AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
+        AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
+        AddHandler Me.buLoeschen.Click, AddressOf Me.buLoeschen_Click
+        AddHandler Me.buCopy.Click, AddressOf Me.buCopy_Click
+        AddHandler Me.buExport.Click, AddressOf Me.buExport_Click
+        AddHandler Me.buImport.Click, AddressOf Me.buImport_Click
+        AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
+        AddHandler Me.buDefaultModul.Click, AddressOf Me.buDefaultModul_Click
+        AddHandler Me.buEditNichtEigeneModul.Click, AddressOf Me.buEditNichtEigeneModul_Click
     End Sub
 
 End Class
