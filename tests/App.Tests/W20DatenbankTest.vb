@@ -52,4 +52,34 @@ Public Class W20DatenbankTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ohne Namen (leeres Pflichtfeld) weist "Speichern" den Verteiler ab: checkName setzt die
+    ''' Meldung des Editors (den Text seines Sprachschlüssels) in die Statuszeile; nichts geht an die
+    ''' Benutzerdatenbank. (Die rote Farbe, die checkName setzt, verwirft LabelLanguage.Forecolor.)
+    ''' </summary>
+    <Fact>
+    Public Sub LeererName_WirdMitMeldungAbgewiesen()
+        Dim l_Statisch As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
+        Dim vorherFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Try
+            If GetType(ModPVscout).GetField("navigationsItemListe", l_Statisch).GetValue(Nothing) Is Nothing Then
+                GetType(ModPVscout).GetMethod("buildNavigation", l_Statisch).Invoke(Nothing, Nothing)
+            End If
+            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", l_Statisch).Invoke(Nothing, Nothing), FirmenEinstellungen)
+            Dim l_Frm As New FrmModulverteiler(Nothing, "", New List(Of Galnelio.Artikel.Modulverteiler), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) "Sprache[" & p_Text & "]")
+            Dim l_Geschrieben As Integer = 0
+            AddHandler l_Frm.schreibeModulverteilerInBenutzerDatenbank, Sub(p_Sender, p_Verteiler) l_Geschrieben += 1
+            l_Frm.txtHerstellername.Text = "Hersteller W20"
+            l_Frm.lab_ModulBezeichnung_extern.Text = "Hersteller W20"
+            l_Frm.lab_ModulName_extern.Text = String.Empty
+
+            l_Frm.buSave.PerformClick()
+
+            Assert.Equal(0, l_Geschrieben)
+            Assert.Equal("Sprache[]", l_Frm.labStatus.Text)
+        Finally
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
 End Class
