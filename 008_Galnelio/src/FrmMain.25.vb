@@ -36,6 +36,9 @@ Partial Public Class FrmMain
     End Sub
     Private Sub mIBearbeitenDatenbankenModulverteiler_Click(sender As Object, e As EventArgs)
         RaiseEvent SetzeDatenbankenModulverteiler(Me)
+        ' ModPVscout hängt den neuen Dialog an Datenbank_Eigenschaften_Aendern_Modulverteiler: er wird gezeigt und wieder abgehängt.
+        RaiseEvent Datenbank_Eigenschaften_Aendern_Modulverteiler(Me, e)
+        Datenbank_Eigenschaften_Aendern_ModulverteilerEvent = Nothing
     End Sub
 
     Private Sub mIBearbeitenDatenbankenAngebotsdaten_Click(sender As Object, e As EventArgs)
