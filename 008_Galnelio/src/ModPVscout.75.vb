@@ -624,6 +624,7 @@ Module ModPVscout
         Add_SetzeStuecklisteZurueck(p_frmMain, New FrmMain.SetzeStuecklisteZurueckEventHandler(AddressOf g_dlgMain_SetzeStuecklisteZurueck))
         Add_StartStuecklistenExport(p_frmMain, New FrmMain.StartStuecklistenExportEventHandler(AddressOf g_dlgMain_StartStuecklistenExport))
         Add_eventStuecklisteStuecklistenExportStart(p_frmMain, New FrmMain.eventStuecklisteStuecklistenExportStartEventHandler(AddressOf stuecklisteStuecklistenExportStart))
+        Add_eventERPExportStart(p_frmMain, New FrmMain.eventERPExportStartEventHandler(AddressOf starteERPExport))
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
