@@ -27,16 +27,20 @@ Partial Public Class FrmMain
         RaiseEvent zeigeProgrammEinstellungenAn(Me, e)
     End Sub
 
+    ' ModPVscout hängt den neu erzeugten Dialog an das Ereignis Datenbank_Eigenschaften_Aendern_*: er wird gezeigt und wieder abgehängt.
     Private Sub mIBearbeitenDatenbankenPVModule_Click(sender As Object, e As EventArgs)
         RaiseEvent SetzeDatenbankenPVModule(Me)
+        RaiseEvent Datenbank_Eigenschaften_Aendern_PVModule(Me, e)
+        Datenbank_Eigenschaften_Aendern_PVModuleEvent = Nothing
     End Sub
 
     Private Sub mIBearbeitenDatenbankenPVSpeicher_Click(sender As Object, e As EventArgs)
         RaiseEvent SetzeDatenbankenPVSpeicher(Me)
+        RaiseEvent Datenbank_Eigenschaften_Aendern_Akku(Me, e)
+        Datenbank_Eigenschaften_Aendern_AkkuEvent = Nothing
     End Sub
     Private Sub mIBearbeitenDatenbankenModulverteiler_Click(sender As Object, e As EventArgs)
         RaiseEvent SetzeDatenbankenModulverteiler(Me)
-        ' ModPVscout hängt den neuen Dialog an Datenbank_Eigenschaften_Aendern_Modulverteiler: er wird gezeigt und wieder abgehängt.
         RaiseEvent Datenbank_Eigenschaften_Aendern_Modulverteiler(Me, e)
         Datenbank_Eigenschaften_Aendern_ModulverteilerEvent = Nothing
     End Sub

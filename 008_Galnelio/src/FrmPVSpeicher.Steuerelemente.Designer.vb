@@ -97,6 +97,12 @@
     Friend WithEvents txtLaenderFreigabe As Galnelio.Controls.TextBox
 
     Private Sub InitializeComponent()
+        ' FrmPVSpeicher.4.Designer.vb verdeckt die Seiten der Basis (pOverview, pEdit, pImportExport, pCopy),
+        ' ohne sie anzulegen: sie sind die Seiten, die FrmDatabase anlegt.
+        Me.pOverview = MyBase.pOverview
+        Me.pEdit = MyBase.pEdit
+        Me.pImportExport = MyBase.pImportExport
+        Me.pCopy = MyBase.pCopy
         Me.lvListeOverview = New Galnelio.Controls.ListView() With {.Name = "lvListeOverview", .Location = New System.Drawing.Point(8, 8)}
         Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport", .Location = New System.Drawing.Point(8, 36)}
         Me.lvListeCopy = New Galnelio.Controls.ListView() With {.Name = "lvListeCopy", .Location = New System.Drawing.Point(8, 64)}
