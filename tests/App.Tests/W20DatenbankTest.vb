@@ -17,16 +17,10 @@ Public Class W20DatenbankTest
     <Fact>
     Public Sub NeuerModulverteiler_NachNeustartInDerDatenbank()
         Dim l_Statisch As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
-        Dim vorherFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim l_Start As New W20Startzustand()
         Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of Galnelio.Artikel.Modulverteiler)))
         Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
         Try
-            ' wie initPanelMain beim Start: die Navigation, dann die Firmeneinstellungen (Farben der Schaltflächen)
-            If GetType(ModPVscout).GetField("navigationsItemListe", l_Statisch).GetValue(Nothing) Is Nothing Then
-                GetType(ModPVscout).GetMethod("buildNavigation", l_Statisch).Invoke(Nothing, Nothing)
-            End If
-            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", l_Statisch).Invoke(Nothing, Nothing), FirmenEinstellungen)
-
             ' wie g_dlgMain_SetzeDatenbankenModulverteiler: der Editor mit der Benutzerliste, sein Speichern an bew
             Dim l_Frm As New FrmModulverteiler(Nothing, "", New List(Of Galnelio.Artikel.Modulverteiler), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) p_Text)
             AddHandler l_Frm.schreibeModulverteilerInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("bew", l_Statisch)), FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler)
@@ -43,7 +37,7 @@ Public Class W20DatenbankTest
             Dim l_Gelesen = ModPVscout.getBenutzerModulverteilerDatabase()
             Assert.Contains(l_Hersteller, l_Gelesen.Select(Function(p_Verteiler) p_Verteiler.Bezeichnung.Bezeichnung))
         Finally
-            ModPVscout.c_FirmenEinstellungen = vorherFirma
+            l_Start.Dispose()
             If l_Vorher Is Nothing Then
                 File.Delete(l_Datei)
             Else
@@ -59,13 +53,7 @@ Public Class W20DatenbankTest
     ''' </summary>
     <Fact>
     Public Sub LeererName_WirdMitMeldungAbgewiesen()
-        Dim l_Statisch As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
-        Dim vorherFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
-        Try
-            If GetType(ModPVscout).GetField("navigationsItemListe", l_Statisch).GetValue(Nothing) Is Nothing Then
-                GetType(ModPVscout).GetMethod("buildNavigation", l_Statisch).Invoke(Nothing, Nothing)
-            End If
-            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", l_Statisch).Invoke(Nothing, Nothing), FirmenEinstellungen)
+        Using New W20Startzustand()
             Dim l_Frm As New FrmModulverteiler(Nothing, "", New List(Of Galnelio.Artikel.Modulverteiler), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) "Sprache[" & p_Text & "]")
             Dim l_Geschrieben As Integer = 0
             AddHandler l_Frm.schreibeModulverteilerInBenutzerDatenbank, Sub(p_Sender, p_Verteiler) l_Geschrieben += 1
@@ -77,9 +65,7 @@ Public Class W20DatenbankTest
 
             Assert.Equal(0, l_Geschrieben)
             Assert.Equal("Sprache[]", l_Frm.labStatus.Text)
-        Finally
-            ModPVscout.c_FirmenEinstellungen = vorherFirma
-        End Try
+        End Using
     End Sub
 
 End Class

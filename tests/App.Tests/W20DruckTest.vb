@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
@@ -16,16 +15,10 @@ Public Class W20DruckTest
     <Fact>
     Public Sub ZweiTeileGewaehlt_PdfMitZweiSeiten()
         Dim vorher As Projekt = ModPVscout.g_projekt
-        Dim vorherFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim l_Start As New W20Startzustand()
         Dim l_Projekt As New Projekt()
         l_Projekt.ProjektdateiNameMitPfad = Path.Combine(Path.GetTempPath(), "w20_druck_" & Guid.NewGuid().ToString("N"))
         Try
-            ' wie initPanelMain beim Start: die Navigation, dann die Firmeneinstellungen (Farben des Drucks)
-            Dim l_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
-            If GetType(ModPVscout).GetField("navigationsItemListe", l_Flags).GetValue(Nothing) Is Nothing Then
-                GetType(ModPVscout).GetMethod("buildNavigation", l_Flags).Invoke(Nothing, Nothing)
-            End If
-            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", l_Flags).Invoke(Nothing, Nothing), FirmenEinstellungen)
             ModPVscout.g_projekt = l_Projekt
             l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMaterialliste, True)
             l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMateriallisteMitPreise, True)
@@ -39,7 +32,7 @@ Public Class W20DruckTest
             Assert.Equal(2, Text.RegularExpressions.Regex.Matches(l_Pdf, "/Type\s*/Page\b").Count)
         Finally
             ModPVscout.g_projekt = vorher
-            ModPVscout.c_FirmenEinstellungen = vorherFirma
+            l_Start.Dispose()
             For Each l_Datei In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Projekt.ProjektdateiNameMitPfad) & "*")
                 File.Delete(l_Datei)
             Next
