@@ -181,14 +181,13 @@ Partial Public Class Projekt
             m_WirtProjekt = value
         End Set
     End Property
-    Private m_Daecher As New DaecherListe
     ''' <summary>die Dachzeichnungen des Projekts, nach ID geordnet</summary>
     Public Property Daecher() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
         Set(ByVal value As DaecherListe)
-            m_Daecher = value
+            Daecherliste = value
         End Set
     End Property
     ''' <summary>die Wirtschaftlichkeitsdaten des Projekts (dasselbe Objekt wie WirtProjekt)</summary>

@@ -786,26 +786,26 @@ Partial Public Class Projekt
     ''' <summary>Die Dächer des Projekts unter den Namen, unter denen die Screens sie lesen.</summary>
     Public ReadOnly Property listeDaecher() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
     End Property
 
     Public ReadOnly Property Dachflaechen() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
     End Property
 
     ''' <summary>Die Verwaltung der Dächer (IstAktiv, Uebernehmen): die Dachliste des Projekts.</summary>
     Public ReadOnly Property Dachverwaltung() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
     End Property
 
     Public ReadOnly Property UmrisseDachflaechen() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
     End Property
 
@@ -1242,7 +1242,7 @@ Partial Public Class Projekt
     ''' <summary>Die Dachzeichnungen des Projekts (die Dächer), wie die Strangverschaltung sie durchläuft.</summary>
     Public ReadOnly Property Dachzeichnung() As DaecherListe
         Get
-            Return m_Daecher
+            Return Daecherliste
         End Get
     End Property
 

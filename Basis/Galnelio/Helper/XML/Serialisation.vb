@@ -209,12 +209,16 @@ Namespace Galnelio.Helper
                 Return l_Ziel
             End Function
 
-            ''' <summary>Entpackt GZip-Daten; der Ergebnisstrom steht am Anfang.</summary>
+            ''' <summary>
+            ''' Entpackt GZip-Daten; der Ergebnisstrom steht am Anfang. Passt die Länge nicht zu der am
+            ''' Ende der Daten vermerkten (ISIZE), fehlt ein Teil der Daten: InvalidDataException.
+            ''' </summary>
             Public Shared Function DeCompress(ByVal p_Bytes As Byte()) As MemoryStream
                 Dim l_Ziel As New MemoryStream()
                 Using l_Zip As New GZipStream(New MemoryStream(p_Bytes), CompressionMode.Decompress)
                     l_Zip.CopyTo(l_Ziel)
                 End Using
+                If p_Bytes.Length < 4 OrElse BitConverter.ToUInt32(p_Bytes, p_Bytes.Length - 4) <> CUInt(l_Ziel.Length Mod 4294967296L) Then Throw New InvalidDataException()
                 l_Ziel.Position = 0
                 Return l_Ziel
             End Function
