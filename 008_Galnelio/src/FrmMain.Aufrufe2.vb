@@ -156,8 +156,15 @@ Partial Public Class FrmMain
     End Property
 
 
-    ''' <summary>Eine Anzeige des Projektverlaufs (die zuletzt geöffneten Projekte), wie reloadProjekverlauf ihn ablegt.</summary>
+    ''' <summary>
+    ''' Eine Anzeige des Projektverlaufs (die zuletzt geöffneten Projekte), wie reloadProjekverlauf ihn
+    ''' ablegt; die des Menüs füllt dabei das Menü neu (LoadProjektVerlauf).
+    ''' </summary>
     Friend Class Projektverlaufanzeige
+        Private ReadOnly m_MenueLaden As Action
+        Public Sub New(Optional ByVal p_MenueLaden As Action = Nothing)
+            m_MenueLaden = p_MenueLaden
+        End Sub
         Public ReadOnly Property Eintraege As New List(Of Galnelio.Projektverlauf)
         ''' <summary>Liest den abgelegten Verlauf neu.</summary>
         Public Sub ladeProjektverlauf(ByVal p_Personalisiert As Boolean)
@@ -165,10 +172,11 @@ Partial Public Class FrmMain
             Galnelio.Helper.XML.Serialisation(Of Galnelio.ProjektverlaufListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), pv, Galnelio.Helper.XML.enumSerialisationType.binary, False)
             Me.Eintraege.Clear()
             If pv IsNot Nothing Then Me.Eintraege.AddRange(pv.List)
+            If m_MenueLaden IsNot Nothing Then m_MenueLaden()
         End Sub
     End Class
     Friend ReadOnly Property ProjektverlaufStartseite As New Projektverlaufanzeige
-    Friend ReadOnly Property ProjektverlaufMenue As New Projektverlaufanzeige
+    Friend ReadOnly Property ProjektverlaufMenue As New Projektverlaufanzeige(AddressOf Me.LoadProjektVerlauf)
 
 End Class
 

@@ -74,4 +74,55 @@ Public Class ProjektdateiTest
         Assert.Same(l_Vorher, l_Offen)
     End Sub
 
+    ''' <summary>
+    ''' Im Hauptfenster: Datei → Neu, Projektname eintragen, speichern (SaveProject unter dem Namen,
+    ''' den der Speichern-unter-Dialog gäbe), Datei → Neu, die Datei öffnen (LoadProject, wie der
+    ''' Öffnen-Dialog und der Projektverlauf): Name und Dach kommen zurück, das Menü der zuletzt
+    ''' geöffneten Projekte zeigt die Datei.
+    ''' </summary>
+    <Fact>
+    Public Sub NeuSpeichernNeuOeffnenImHauptfenster()
+        Dim l_Datei As String = neueDatei()
+        Dim l_AltFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim l_AltProjekt As Projekt = ModPVscout.g_projekt
+        Dim l_AltFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            ' der Projektverlauf liegt bei den Anwenderdaten: ein eigener Ordner für den Test
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.GetDirectoryName(l_Datei))
+            ' das Hauptfenster, wie der Startbildschirm es anlegt
+            Assert.True(ModPVscout.HauptfensterAnlegen())
+
+            ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
+            ModPVscout.g_projekt.Projektdaten.Projektname = "Scheune Nord"
+            ModPVscout.g_projekt.Daecherliste(0).Name = "Süddach"
+            ModPVscout.g_projekt.ProjektdateiNameMitPfad = l_Datei
+            Assert.True(ModPVscout.SaveProject(Nothing))
+
+            ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
+            Assert.Equal("", ModPVscout.g_projekt.Projektdaten.Projektname & "")
+            ' die Frage nach Updates, die OpenProject stellt, wenn die Datei der Dachzeichnungen
+            ' fehlt und ein Netzwerk da ist, wird mit Nein beantwortet (geschlossen)
+            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                AddHandler l_Antwort.Tick, Sub()
+                                               For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                   If l_Form.Modal Then l_Form.Close()
+                                               Next
+                                           End Sub
+                l_Antwort.Start()
+                Assert.True(ModPVscout.LoadProject(l_Datei, False))
+            End Using
+
+            Assert.Equal("Scheune Nord", ModPVscout.g_projekt.Projektdaten.Projektname)
+            Assert.Equal("Süddach", ModPVscout.g_projekt.Daecherliste(0).Name)
+            Assert.Equal(l_Datei, CStr(ModPVscout.g_dlgMain.mIDateiProjektVerlauf.DropDownItems(0).Tag))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
+            If ModPVscout.g_dlgMain IsNot Nothing AndAlso ModPVscout.g_dlgMain IsNot l_AltFenster Then ModPVscout.g_dlgMain.Dispose()
+            ModPVscout.g_dlgMain = l_AltFenster
+            ModPVscout.g_projekt = l_AltProjekt
+            ModPVscout.c_FirmenEinstellungen = l_AltFirma
+        End Try
+    End Sub
+
 End Class
