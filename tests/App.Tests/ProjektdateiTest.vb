@@ -125,4 +125,29 @@ Public Class ProjektdateiTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Die Produktdatenbanken beim Start: die DCOptimizer-Datenbank, wie erzeugeDCOptimizerDB sie
+    ''' in den Datenbankordner der Anwenderdaten schreibt, liest der Startbildschirm
+    ''' (DatenbankenEinlesen) ein; getDCOptimizerDatabase gibt danach ihre Artikel.
+    ''' </summary>
+    <Fact>
+    Public Sub StartLiestDieDatenbanken()
+        Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.GetDirectoryName(neueDatei()))
+            System.IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+            Dim l_Liste As List(Of Galnelio.Artikel.DCOptimizer) = Galnelio.Artikel.DCOptimizer.getHardcodedArtikel()
+            Galnelio.Serialisation.XmlSerializer.SerializeToFile(db.getDCOptimizerDbFileName(), l_Liste, enumSerialisationType.Komprimiert, False)
+
+            Dim l_Splash As New LANDANEX.FrmSplash(Function() True, Sub() Return)
+            Assert.True(l_Splash.DatenbankenEinlesen())
+
+            Assert.Equal(l_Liste.Select(Function(a) a.Artikelnummer), ModPVscout.getDCOptimizerDatabase().Select(Function(a) a.Artikelnummer))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
+            ' die Datenbanken wieder aus dem Ordner des Programms, wie jeder Getter sie läse
+            ModPVscout.reloadDatenbanken()
+        End Try
+    End Sub
+
 End Class
