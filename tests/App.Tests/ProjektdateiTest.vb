@@ -86,11 +86,15 @@ Public Class ProjektdateiTest
         Dim l_AltFenster As FrmMain = ModPVscout.g_dlgMain
         Dim l_AltProjekt As Projekt = ModPVscout.g_projekt
         Dim l_AltFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        ' die Navigationstabelle, die der Start (initPanelMain) genau einmal anlegt
+        Dim l_Navigation As System.Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+        Dim l_AltNavigation As Object = l_Navigation.GetValue(Nothing)
         Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Try
             ' der Projektverlauf liegt bei den Anwenderdaten: ein eigener Ordner für den Test
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.GetDirectoryName(l_Datei))
             ' das Hauptfenster, wie der Startbildschirm es anlegt
+            l_Navigation.SetValue(Nothing, Nothing)
             Assert.True(ModPVscout.HauptfensterAnlegen())
 
             ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
@@ -122,6 +126,7 @@ Public Class ProjektdateiTest
             ModPVscout.g_dlgMain = l_AltFenster
             ModPVscout.g_projekt = l_AltProjekt
             ModPVscout.c_FirmenEinstellungen = l_AltFirma
+            l_Navigation.SetValue(Nothing, l_AltNavigation)
         End Try
     End Sub
 
