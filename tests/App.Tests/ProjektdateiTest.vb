@@ -37,8 +37,11 @@ Public Class ProjektdateiTest
         Dim l_Datei As String = neueDatei()
         Dim l_Projekt As New Projekt
         l_Projekt.Projektdaten.Projektname = "Scheune Nord"
-        ' ein neues Projekt hat ein Dach (ID 1), in das gezeichnet wird
-        l_Projekt.Daecherliste(0).Name = "Süddach"
+        ' ein neues Projekt hat ein Dach (ID 1), in das gezeichnet wird: 12,5 m × 6,4 m
+        Dim l_Dach As PVscout.Dachzeichnung.DatenDachzeichnung = CType(l_Projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung)
+        l_Dach.Name = "Süddach"
+        l_Dach.DachAbmessung_a_mm = 12500D
+        l_Dach.DachAbmessung_b_mm = 6400D
         Dim l_Wirt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         l_Wirt.WirtProjektdaten = New Galnelio.Wirtschaftlichkeit.Konverter.Projektdaten With {.Anlagengroesse = 10D, .SpezJahresertrag = 950, .Nutzungsdauer = 20}
         l_Projekt.Wirtschaftlichkeit = l_Wirt
@@ -49,6 +52,8 @@ Public Class ProjektdateiTest
         Assert.Equal("Scheune Nord", l_Gelesen.Projektdaten.Projektname)
         Assert.Equal(1, l_Gelesen.Daecherliste.Count)
         Assert.Equal("Süddach", l_Gelesen.Daecherliste(0).Name)
+        Assert.Equal(12500D, CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).DachAbmessung_a_mm)
+        Assert.Equal(6400D, CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).DachAbmessung_b_mm)
         Assert.Equal(10D, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.Anlagengroesse)
         Assert.Equal(950, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.SpezJahresertrag)
         Assert.Equal(20, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.Nutzungsdauer)

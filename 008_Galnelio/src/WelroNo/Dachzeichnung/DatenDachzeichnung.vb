@@ -64,22 +64,22 @@ Namespace PVscout.Dachzeichnung
 
             Select Case p_reader.LocalName
 
-                Case "Dachabmessung_a_mm"
+                Case "Dachabmessung_a_mm", "DachAbmessung_a_mm"
                     m_DachAbmessung_a_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
-                Case "Dachabmessung_b_mm"
+                Case "Dachabmessung_b_mm", "DachAbmessung_b_mm"
                     m_DachAbmessung_b_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
-                Case "Dachabmessung_c_mm"
+                Case "Dachabmessung_c_mm", "DachAbmessung_c_mm"
                     m_DachAbmessung_c_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
-                Case "Dachabmessung_d_mm"
+                Case "Dachabmessung_d_mm", "DachAbmessung_d_mm"
                     m_DachAbmessung_d_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
-                Case "Dachabmessung_e_mm"
+                Case "Dachabmessung_e_mm", "DachAbmessung_e_mm"
                     m_DachAbmessung_e_mm = Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D)
 
-                Case "SonnenEinfallswinkel_grad"
+                Case "SonnenEinfallswinkel_grad", "SonnenEinfallwinkel_grad"
                     m_SonnenEinfallwinkel_grad = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadString(), 0)
 
                 Case "Stahlqualitaet" 'Version 3beta4
