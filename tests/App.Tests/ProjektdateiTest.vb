@@ -42,6 +42,7 @@ Public Class ProjektdateiTest
         l_Dach.Name = "Süddach"
         l_Dach.DachAbmessung_a_mm = 12500D
         l_Dach.DachAbmessung_b_mm = 6400D
+        l_Dach.UessTyp2 = True
         Dim l_Wirt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         l_Wirt.WirtProjektdaten = New Galnelio.Wirtschaftlichkeit.Konverter.Projektdaten With {.Anlagengroesse = 10D, .SpezJahresertrag = 950, .Nutzungsdauer = 20}
         l_Projekt.Wirtschaftlichkeit = l_Wirt
@@ -54,6 +55,7 @@ Public Class ProjektdateiTest
         Assert.Equal("Süddach", l_Gelesen.Daecherliste(0).Name)
         Assert.Equal(12500D, CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).DachAbmessung_a_mm)
         Assert.Equal(6400D, CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).DachAbmessung_b_mm)
+        Assert.True(CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).UessTyp2)
         Assert.Equal(10D, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.Anlagengroesse)
         Assert.Equal(950, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.SpezJahresertrag)
         Assert.Equal(20, l_Gelesen.Wirtschaftlichkeit.WirtProjektdaten.Nutzungsdauer)

@@ -610,7 +610,7 @@ Namespace PVscout.Dachzeichnung
                     ' InvalidCastException.
                     m_BlitzschutzVorhanden = CBool(p_reader.ReadString())
 
-                Case "UessTyp"
+                Case "UessTyp", "UessTy2"
                     ' The element UessTyp is stored in m_UessTyp2.
                     m_UessTyp2 = CBool(p_reader.ReadString())
 
