@@ -5,8 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' Die Projektdatei, wie Datei → Speichern (ModPVscout.SaveProject: Serialisierer.Speichere,
 ''' komprimiertes XML) sie schreibt und Datei → Öffnen (ModPVscout.OpenProject:
-''' Serialisation(Of Projekt).startDeSerialize mit dem Dateinamen) sie liest. Das Hauptfenster,
-''' das beide Routinen außerdem bedienen, lässt sich im Test noch nicht anlegen.
+''' Serialisation(Of Projekt).startDeSerialize mit dem Dateinamen) sie liest, auch im
+''' Hauptfenster mit dem Projektverlauf; dazu die Datenbanken, die der Start einliest.
 ''' </summary>
 Public Class ProjektdateiTest
 
@@ -151,8 +151,9 @@ Public Class ProjektdateiTest
             Dim l_Liste As List(Of Galnelio.Artikel.DCOptimizer) = Galnelio.Artikel.DCOptimizer.getHardcodedArtikel()
             Galnelio.Serialisation.XmlSerializer.SerializeToFile(db.getDCOptimizerDbFileName(), l_Liste, enumSerialisationType.Komprimiert, False)
 
-            Dim l_Splash As New LANDANEX.FrmSplash(Function() True, Sub() Return)
-            Assert.True(l_Splash.DatenbankenEinlesen())
+            Using l_Splash As New LANDANEX.FrmSplash(Function() True, Sub() Return)
+                Assert.True(l_Splash.DatenbankenEinlesen())
+            End Using
 
             Assert.Equal(l_Liste.Select(Function(a) a.Artikelnummer), ModPVscout.getDCOptimizerDatabase().Select(Function(a) a.Artikelnummer))
         Finally
