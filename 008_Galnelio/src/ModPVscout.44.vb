@@ -258,11 +258,10 @@ Partial Public Module ModPVscout
                         End If
                     Next
 
-                    ' Only combinations in which exactly two inverters can take storage are kept,
-                    ' whether hybrid or with a non-empty KombinierbarePvSpeicher list.
-                    ' Combinations with one or three such inverters are discarded. An empty result
-                    ' still leaves m_neueKombis non-Nothing.
-                    If kombiSpeicher = 2 Then
+                    ' Only combinations in which at most one inverter can take storage are kept,
+                    ' whether hybrid or with a non-empty KombinierbarePvSpeicher list. An empty
+                    ' result still leaves m_neueKombis non-Nothing.
+                    If kombiSpeicher < 2 Then
                         m_NeueKombinationen.add_check_Kombination(kombi_Pos, False)
                     End If
 
