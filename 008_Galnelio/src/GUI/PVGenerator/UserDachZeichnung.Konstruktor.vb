@@ -7,6 +7,8 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Public Sub New(ByVal p_frmMain As FrmMain)
         InitializeComponent()
+        m_listDatenDachzeichnungZurueck = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
+        m_listDatenDachzeichnungVor = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
         init_roof(p_frmMain)
     End Sub
 
