@@ -33,7 +33,7 @@ Partial Public Module ModPVscout
 
 #Region "procedures that are called when the user has selected something in the GUI"
 #Region "Modul"
-  Private Sub g_dlgMain_schreibeDiePVFilterInsProjekt(ByVal sender As Object, ByVal p_filter As Object, ByVal p_liste As Object)
+  Private Sub g_dlgMain_schreibeDiePVFilterInsProjekt(ByVal sender As Object, ByVal p_filter As Object, ByVal p_liste As Object) Handles g_dlgMain.speicherPVModuleFilterInProjekt
     PVModuleFilterListe = p_liste
   End Sub
 
@@ -94,7 +94,7 @@ Partial Public Module ModPVscout
 
   End Sub
 
-  Private Sub LesePVModuleFilterVonProjekt(ByVal sender As Object, ByVal aktuellerFilter As Object, ByVal p_func As Object)
+  Private Sub LesePVModuleFilterVonProjekt(ByVal sender As Object, ByVal aktuellerFilter As Object, ByVal p_func As Object) Handles g_dlgMain.LesePVModuleFilterVonProjekt
     PVModuleFilterAufGuiSchreiben(aktuellerFilter, p_func)
   End Sub
 
@@ -106,7 +106,7 @@ Partial Public Module ModPVscout
   End Sub
 
 
-  Private Sub g_dlgMain_UserAuswahlModultyp_SchreibeWerteAufGui(ByVal sender As Object, ByVal p_filter As Object, ByVal func As Object)
+  Private Sub g_dlgMain_UserAuswahlModultyp_SchreibeWerteAufGui(ByVal sender As Object, ByVal p_filter As Object, ByVal func As Object) Handles g_dlgMain.SchreibePVModuleAufGui
     Dim l_pvModulDatenbank As List(Of Galnelio.Artikel.PVModul) = getPVModulDatabase()
 
     ' Without a filter, a default FilterPVModule presorts the whole database, so the list is never
@@ -131,7 +131,7 @@ Partial Public Module ModPVscout
   End Sub
 
 
-  Private Sub g_dlgMain_UserAuswahlModultyp_SelektierePVModulAufGui(ByVal sender As Object, ByVal func As Object)
+  Private Sub g_dlgMain_UserAuswahlModultyp_SelektierePVModulAufGui(ByVal sender As Object, ByVal func As Object) Handles g_dlgMain.SelektierePVModulAufGui
     'hier muss abgefragt werden, ob a) die Umgebung selektiert ist. Dann soll das Modul im Dialog angezeigt werden
     'oder doch umgebung 0 
     Dim l_Dachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = Nothing
