@@ -126,19 +126,22 @@ Partial Public Class UserMainFrame
             Me.Controls.Add(userDachAuswahl1)
             userDachAuswahl1.AutoScrollMargin = New Size(0, 50)
             Me.add("userDachAuswahl1", userDachAuswahl1)
+            p_frmMain.addHandlers(userDachAuswahl1)
 
             userGeneratorDaten1 = New UserGeneratorDaten
             setzeStandardWerte(userGeneratorDaten1, "userGeneratorDaten1")
             Me.Controls.Add(userGeneratorDaten1)
             userGeneratorDaten1.AutoScrollMargin = New Size(0, 50)
-            Me.add("userGeneratorDaten1", userGeneratorDaten1)
+            Me.add("PVGenerator", userGeneratorDaten1)
+            p_frmMain.addHandlers(userGeneratorDaten1)
 
             ' The owning FrmMain is handed to the drawing page. TryCast passes Nothing instead of
             ' throwing when the parent chain differs.
             userDachZeichnung1 = New GUI.PVGenerator.UserDachZeichnung(TryCast(Me.Parent.Parent, FrmMain))
             setzeStandardWerte(userDachZeichnung1, "userDachZeichnung1")
             Me.Controls.Add(userDachZeichnung1)
-            Me.add("userDachZeichnung1", userDachZeichnung1)
+            Me.add("FrmDach", userDachZeichnung1)
+            p_frmMain.addHandlers(userDachZeichnung1)
             menuUserDachzeichnung = New GUI.PVGenerator.UserMenuDachzeichnung()
 
             userAbfrageParameter1 = New GUI.Auslegung.UserAbfrageParameter
@@ -496,6 +499,9 @@ Partial Public Class UserMainFrame
             End If
         Next
         If aktiv Is Nothing Then Exit Sub
+        ' The main window answers SelectedIDChanged by showing the step again (gotoPage,
+        ' G_dlgMain_NeueAuswahl); a step already shown raises nothing more, or that never ends.
+        If aktiv Is Me.SelectedElement Then Exit Sub
         For Each eintrag As DictionaryEntry In Me.Elements
             If eintrag.Value IsNot aktiv Then CType(eintrag.Value, Control).Visible = False
         Next
