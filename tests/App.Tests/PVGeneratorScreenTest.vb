@@ -19,28 +19,62 @@ Public Class PVGeneratorScreenTest
     End Function
 
     ''' <summary>
-    ''' Der Filter der Modulauswahl, wie die Auswahl ihn an die Datenbank gibt
-    ''' (PVModuleVorsortieren): Leistung 250..300 W schliesst beide Grenzen ein, die Technologie
-    ''' lässt nur monokristalline Module durch: von 250 mono, 300 mono, 301 mono, 280 poly bleiben
-    ''' 250 und 300.
+    ''' Die Firmeneinstellungen, aus denen die Steuerelemente des Hauptfensters ihre Farben lesen, wie
+    ''' der Start sie vor dem Hauptfenster anlegt (Tooltip, Navigation, Einstellungen); gibt die
+    ''' vorigen zurück.
+    ''' </summary>
+    Private Shared Function startEinstellungen() As FirmenEinstellungen
+        Dim vorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        GetType(ModPVscout).GetMethod("prepareTooltip", privat).Invoke(Nothing, Nothing)
+        If GetType(ModPVscout).GetField("navigationsItemListe", privat).GetValue(Nothing) Is Nothing Then
+            GetType(ModPVscout).GetMethod("buildNavigation", privat).Invoke(Nothing, Nothing)
+        End If
+        ModPVscout.c_FirmenEinstellungen = DirectCast(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", privat).Invoke(Nothing, Nothing), FirmenEinstellungen)
+        Return vorher
+    End Function
+
+    ''' <summary>
+    ''' Die Modulauswahl mit Filter, wie die Filtermaske sie über das Hauptfenster anfragt
+    ''' (FrmMain.schreibeWerte -> SchreibePVModuleAufGui -> ModPVscout filtert die Moduldatenbank):
+    ''' Leistung 250..300 W schliesst beide Grenzen ein, die Technologie lässt nur monokristalline
+    ''' Module durch: von 250 mono, 300 mono, 301 mono (Katalog) und 280 poly (zweite Datenbank)
+    ''' kommen 250 und 300 an.
     ''' </summary>
     <Fact>
-    Public Sub Modulfilter_LeistungUndTechnologie()
-        Dim datenbank As New List(Of PVModul) From {
-            neuesModul(250, Zellen.MONOKRISTALLIEN), neuesModul(300, Zellen.MONOKRISTALLIEN),
-            neuesModul(301, Zellen.MONOKRISTALLIEN), neuesModul(280, Zellen.POLYKRISTALLIEN)}
-        Dim filter As New FilterPVModule()
-        filter.LeistungsBereich_checked = True
-        filter.LeistungsBereich_Von_Wp = 250
-        filter.LeistungsBereich_Bis_Wp = 300
-        filter.Technologie_checked = True
-        filter.Technologie = Zellen.MONOKRISTALLIEN
+    Public Sub Modulauswahl_MitFilter_UeberDasHauptfenster()
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim katalog As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", privat)
+        Dim zweite As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVForum", privat)
+        Dim vorherKatalog As Object = katalog.GetValue(Nothing)
+        Dim vorherZweite As Object = zweite.GetValue(Nothing)
+        Dim vorherFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim vorherEinstellungen As FirmenEinstellungen = startEinstellungen()
+        Try
+            katalog.SetValue(Nothing, New List(Of PVModul) From {
+                neuesModul(250, Zellen.MONOKRISTALLIEN), neuesModul(300, Zellen.MONOKRISTALLIEN), neuesModul(301, Zellen.MONOKRISTALLIEN)})
+            zweite.SetValue(Nothing, New List(Of PVModul) From {neuesModul(280, Zellen.POLYKRISTALLIEN)})
+            Dim filter As New FilterPVModule()
+            filter.LeistungsBereich_checked = True
+            filter.LeistungsBereich_Von_Wp = 250
+            filter.LeistungsBereich_Bis_Wp = 300
+            filter.Technologie_checked = True
+            filter.Technologie = Zellen.MONOKRISTALLIEN
 
-        Dim anzahl As Integer
-        Dim gefiltert As List(Of PVModul) = filter.PVModuleVorsortieren(datenbank, anzahl)
+            Dim angezeigt As List(Of PVModul) = Nothing
+            Using hauptfenster As New FrmMain(), filtermaske As New GUI.PVGenerator.UserFilterPVModule()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.schreibeWerte(filtermaske, filter, Sub(p_liste) angezeigt = p_liste)
+            End Using
 
-        Assert.Equal(New Decimal() {250, 300}, gefiltert.Select(Function(m) m.Pmpp_W).ToArray())
-        Assert.Equal(4, datenbank.Count)
+            Assert.NotNull(angezeigt)
+            Assert.Equal(New Decimal() {250, 300}, angezeigt.Select(Function(m) m.Pmpp_W).ToArray())
+        Finally
+            ModPVscout.g_dlgMain = vorherFenster
+            ModPVscout.c_FirmenEinstellungen = vorherEinstellungen
+            katalog.SetValue(Nothing, vorherKatalog)
+            zweite.SetValue(Nothing, vorherZweite)
+        End Try
     End Sub
 
     ''' <summary>
