@@ -49,6 +49,8 @@ Public Class PVGeneratorScreenTest
         Dim vorherKatalog As Object = katalog.GetValue(Nothing)
         Dim vorherZweite As Object = zweite.GetValue(Nothing)
         Dim vorherFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", privat)
+        Dim vorherNavigation As Object = navigation.GetValue(Nothing)
         Dim vorherEinstellungen As FirmenEinstellungen = startEinstellungen()
         Try
             katalog.SetValue(Nothing, New List(Of PVModul) From {
@@ -72,6 +74,7 @@ Public Class PVGeneratorScreenTest
         Finally
             ModPVscout.g_dlgMain = vorherFenster
             ModPVscout.c_FirmenEinstellungen = vorherEinstellungen
+            navigation.SetValue(Nothing, vorherNavigation)
             katalog.SetValue(Nothing, vorherKatalog)
             zweite.SetValue(Nothing, vorherZweite)
         End Try
