@@ -66,24 +66,30 @@ Partial Public Class Verschaltung
 
     ' Die Stufen und Werte unter den Namen, unter denen Auslegung, Ausdruck und Kombination sie lesen.
 
-    ''' <summary>Die Verschaltung, wie sie gerade steht (die Tabelle der Auslegung nimmt eine Kopie davon).</summary>
+    ''' <summary>
+    ''' Die Verschaltung, wie sie gerade steht, für die Tabelle der Auslegung: mit eigenen
+    ''' Anschlussklemmen, denn die Suche (VerschaltungAufEinenMPP) setzt die Klemmen danach für den
+    ''' nächsten Versuch zurück, und Copy teilt die Klemmenliste.
+    ''' </summary>
     Public ReadOnly Property Debuginfo As Verschaltung
         Get
-            Return Me
+            Dim stand As Verschaltung = Me.Copy()
+            If m_arrAnschlussklemmen IsNot Nothing Then stand.ArrAnschlussklemmen = m_arrAnschlussklemmen.Copy()
+            Return stand
         End Get
     End Property
 
     Private m_InitialStrings As Double = -1
 
     ''' <summary>
-    ''' Die Stränge, mit denen die Verschaltung in die Tabelle der Auslegung geht; ungesetzt die
-    ''' angeschlossenen Stränge.
+    ''' Die Module, mit denen die Verschaltung in die Tabelle der Auslegung geht (ihr Schlüssel
+    ''' Position-Modulanzahl); ungesetzt die angeschlossenen Module.
     ''' </summary>
     Public Property InitialStrings As Double
         Get
             If m_InitialStrings < 0 Then
                 If m_arrAnschlussklemmen Is Nothing Then Return 0
-                Return m_arrAnschlussklemmen.getAnzahlStraenge()
+                Return m_arrAnschlussklemmen.getGesamtmodulanzahl()
             End If
             Return m_InitialStrings
         End Get
