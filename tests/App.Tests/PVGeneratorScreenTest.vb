@@ -108,4 +108,37 @@ Public Class PVGeneratorScreenTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Schritte des Reiters "PV-Generator", wie das Hauptfenster sie zeigt (initialisieren,
+    ''' ShowUserCtrl mit dem Bildschirm des Navigationsschritts): "PVGenerator" zeigt die
+    ''' Generatordaten, "FrmDach" (Dachmaße) die Dachzeichnung.
+    ''' </summary>
+    <Fact>
+    Public Sub Navigation_ZeigtGeneratordatenUndDachzeichnung()
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", privat)
+        Dim vorherNavigation As Object = navigation.GetValue(Nothing)
+        Dim vorherProjekt As Projekt = ModPVscout.g_projekt
+        Dim vorherFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim vorherEinstellungen As FirmenEinstellungen = startEinstellungen()
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Assert.IsType(Of UserGeneratorDaten)(hauptfenster.AktivesModul)
+
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Assert.IsType(Of GUI.PVGenerator.UserDachZeichnung)(hauptfenster.AktivesModul)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherEinstellungen
+            ModPVscout.g_dlgMain = vorherFenster
+            navigation.SetValue(Nothing, vorherNavigation)
+        End Try
+    End Sub
+
 End Class

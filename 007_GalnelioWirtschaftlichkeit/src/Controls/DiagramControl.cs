@@ -269,7 +269,8 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
 		{
 			base.OnPaint (e);
 			
-			diagram.PaintDiagram(e.Graphics, diaPos, diagramData);
+			// Ohne Projekt gibt es nichts zu zeichnen (Mono zeichnet schon beim Refresh aus InitializeComponent).
+			if (project != null) diagram.PaintDiagram(e.Graphics, diaPos, diagramData);
 		}
 		protected override void Dispose(bool disposing)
 		{

@@ -1,6 +1,33 @@
 Namespace GUI.Auslegung
 Partial Class UserAuslegungAlternative
 
+    ''' <summary>
+    ''' Der Designer dieser Seite stellt die Ergebnisgruppe grpAuslegungErgebnis mit ihren Werten und der
+    ''' Liste pScrollerForItems um, die UserAuslegung nur deklariert (ihr Designer legt sie nicht an, der
+    ''' Konstruktor warf NullReference): sie entstehen hier vor InitializeComponent.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+        Me.grpAuslegungErgebnis = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpAuslegungErgebnis"}
+        Me.labHelpMessage = New Galnelio.Controls.LabelLanguage() With {.Name = "labHelpMessage"}
+        Me.labGesamtLeistung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labGesamtLeistung"}
+        Me.labPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPhasenschieflast"}
+        Me.labLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labLeistungsverhaeltnis"}
+        Me.labPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPR"}
+        Me.labSpezErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labSpezErtrag"}
+        Me.labAnzahlWR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlWR"}
+        Me.labAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlModule"}
+        Me.labCosPhi = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labCosPhi"}
+        Me.pScrollerForItems = New Galnelio.Controls.Panel() With {.Name = "pScrollerForItems", .AutoScroll = True}
+        Me.pDummyScrollingInner = New Galnelio.Controls.Panel() With {.Name = "pDummyScrollingInner"}
+        Me.pScrollerForItems.Controls.Add(Me.pDummyScrollingInner)
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.pScrollerForItems}
+            Me.grpAuslegungErgebnis.Controls.Add(feld)
+        Next
+        Me.Controls.Add(Me.grpAuslegungErgebnis)
+        InitializeComponent()
+    End Sub
+
     ' UserAuslegungAlternative.2 nennt die Liste der Alternativen lvAlternativen; der Designer hält sie als lvListe.
     Private ReadOnly Property lvAlternativen As Galnelio.Controls.ListView
         Get
