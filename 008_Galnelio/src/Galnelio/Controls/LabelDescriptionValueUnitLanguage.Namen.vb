@@ -7,6 +7,25 @@ Namespace Galnelio.Controls
     Partial Class LabelDescriptionValueUnitLanguage
 
         ''' <summary>
+        ''' Legt die drei Beschriftungen an, die der Designer-Teil nur nennt (ohne sie setzte der
+        ''' Designer jeder Maske Font und Maske auf Nothing), mit den Vorgaben der Eigenschaften:
+        ''' Beschreibung 200, Wert 100, Einheit 50 breit, Abstände 2, Höhe 23.
+        ''' </summary>
+        Public Sub New()
+            InitializeComponent()
+            labDescription = New LabelLanguage With {.Name = "labDescription", .Width = 200}
+            labValue = New Galnelio.Controls.LabelMaskedLanguage With {.Name = "labValue", .Width = 100}
+            labUnit = New LabelLanguage With {.Name = "labUnit", .Width = 50}
+            Me.Controls.Add(labDescription)
+            Me.Controls.Add(labValue)
+            Me.Controls.Add(labUnit)
+            m_PaddingBetweenDescriptionAndValue = 2
+            m_PaddingBetweenValueAndUnit = 2
+            Me.Height = 23
+            setzeControls()
+        End Sub
+
+        ''' <summary>
         ''' Der Text im Wertfeld, wie TextValue.
         ''' </summary>
         <System.ComponentModel.Browsable(False)> _

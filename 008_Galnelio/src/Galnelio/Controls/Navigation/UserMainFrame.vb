@@ -476,9 +476,9 @@ Partial Public Class UserMainFrame
         If m_speicherOptimiert = True Then
             Me.Elements.Clear()
         End If
-        ' Hashtable.Add throws ArgumentException when the key is already present, the empty string
-        ' included, so each key can be registered only once.
-        Me.Elements.Add(key, item)
+        ' Pages registered without a key are kept under their type name (Hashtable.Add threw on
+        ' the second empty key and ended initUserControls before the later pages were created).
+        Me.Elements.Add(If(key = String.Empty, item.GetType().FullName, key), item)
     End Sub
 
     ''' <summary>
