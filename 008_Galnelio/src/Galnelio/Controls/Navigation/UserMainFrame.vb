@@ -84,42 +84,49 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(UserPVSpeicherFilter1, "UserPVSpeicherFilter1")
             Me.Controls.Add(UserPVSpeicherFilter1)
             Me.add("UserPVSpeicherFilter1", UserPVSpeicherFilter1)
+            p_frmMain.addHandlers(UserPVSpeicherFilter1)
 
             UserPVSpeicherErgebnis1 = New GUI.PVSpeicher.UserPVSpeicherErgebnis(False)
             setzeStandardWerte(UserPVSpeicherErgebnis1, "UserPVSpeicherErgebnis1")
             Me.Controls.Add(UserPVSpeicherErgebnis1)
-            Me.add("UserPVSpeicherErgebnis1", UserPVSpeicherErgebnis1)
+            Me.add("PVSpeicherErgebnisUebersicht", UserPVSpeicherErgebnis1)
+            p_frmMain.addHandlers(UserPVSpeicherErgebnis1)
 
             UserPVSpeicherAlternativen1 = New GUI.PVSpeicher.UserPVSpeicherAlternativen
             setzeStandardWerte(UserPVSpeicherAlternativen1, "")
             Me.Controls.Add(UserPVSpeicherAlternativen1)
-            Me.add("", UserPVSpeicherAlternativen1)
+            Me.add("PVSpeicher", UserPVSpeicherAlternativen1)
+            p_frmMain.addHandlers(UserPVSpeicherAlternativen1)
 
             UserPVSpeicherPraesentation1 = New GUI.PVSpeicher.UserPVSpeicherPraesentation
             setzeStandardWerte(UserPVSpeicherPraesentation1, "UserPVSpeicherPraesentation1")
             Me.Controls.Add(UserPVSpeicherPraesentation1)
-            Me.add("UserPVSpeicherPraesentation1", UserPVSpeicherPraesentation1)
+            Me.add("PVSpeicherPraes", UserPVSpeicherPraesentation1)
+            p_frmMain.addHandlers(UserPVSpeicherPraesentation1)
 
             userStueckliste1 = New GUI.Warenkorb.UserStueckliste
             setzeStandardWerte(userStueckliste1, "userStueckliste1")
             Me.Controls.Add(userStueckliste1)
             Me.add("userStueckliste1", userStueckliste1)
+            p_frmMain.addHandlers(userStueckliste1)
 
             userMonitoring1 = New GUI.Warenkorb.UserMonitoring
             setzeStandardWerte(userMonitoring1, "userMonitoring1")
             Me.Controls.Add(userMonitoring1)
             Me.add("userMonitoring1", userMonitoring1)
+            p_frmMain.addHandlers(userMonitoring1)
 
             userManuelleBearbeitung1 = New GUI.Warenkorb.UserManuelleBearbeitung
             setzeStandardWerte(userManuelleBearbeitung1, "userManuelleBearbeitung1")
-            ' This page is added to Controls but not to Elements, so it cannot be looked up
-            ' through Elements.
             Me.Controls.Add(userManuelleBearbeitung1)
+            Me.add("StuecklisteEingabe", userManuelleBearbeitung1)
+            p_frmMain.addHandlers(userManuelleBearbeitung1)
 
             userPreiskalkulation1 = New GUI.Warenkorb.UserPreiskalkulation_PVscout
             setzeStandardWerte(userPreiskalkulation1, "userPreiskalkulation1")
             Me.Controls.Add(userPreiskalkulation1)
-            Me.add("userPreiskalkulation1", userPreiskalkulation1)
+            Me.add("Preiskalkulation", userPreiskalkulation1)
+            p_frmMain.addHandlers(userPreiskalkulation1)
 
             userDachAuswahl1 = New UserDachAuswahl
             setzeStandardWerte(userDachAuswahl1, "userDachAuswahl1")
@@ -155,17 +162,20 @@ Partial Public Class UserMainFrame
             UserWirtschaftlichkeitsFinanzierung1 = New GUI.Service.UserWirtschaftlichkeitsFinanzierung
             setzeStandardWerte(UserWirtschaftlichkeitsFinanzierung1, "userWirtschaftlichkeitsFinanzierung1")
             Me.Controls.Add(UserWirtschaftlichkeitsFinanzierung1)
-            Me.add("userWirtschaftlichkeitsFinanzierung1", UserWirtschaftlichkeitsFinanzierung1)
+            Me.add("Wirtschaftlichkeit", UserWirtschaftlichkeitsFinanzierung1)
+            p_frmMain.addHandlers(UserWirtschaftlichkeitsFinanzierung1)
 
             UserWirtschaftlichkeitsAnalyse1 = New GUI.Service.UserWirtschaftlichkeitsAnalyse
             setzeStandardWerte(UserWirtschaftlichkeitsAnalyse1, "userWirtschaftlichkeitsAnalyse1")
             Me.Controls.Add(UserWirtschaftlichkeitsAnalyse1)
-            Me.add("userWirtschaftlichkeitsAnalyse1", UserWirtschaftlichkeitsAnalyse1)
+            Me.add("WirtschaftlichkeitUebersicht", UserWirtschaftlichkeitsAnalyse1)
+            p_frmMain.addHandlers(UserWirtschaftlichkeitsAnalyse1)
 
             userWirtschaftlichkeitAusgabe1 = New UserWirtschaftlichkeitAusgabe
             setzeStandardWerte(userWirtschaftlichkeitAusgabe1, "userWirtschaftlichkeitAusgabe1")
             Me.Controls.Add(userWirtschaftlichkeitAusgabe1)
-            Me.add("userWirtschaftlichkeitAusgabe1", userWirtschaftlichkeitAusgabe1)
+            Me.add("WirtschaftlichkeitErgebnis", userWirtschaftlichkeitAusgabe1)
+            p_frmMain.addHandlers(userWirtschaftlichkeitAusgabe1)
 
             userPraesentation1 = New GUI.Report.UserPraesentation
             setzeStandardWerte(userPraesentation1, "userPraesentation1")
