@@ -483,6 +483,12 @@ Partial Public Class Projekt
                             m_DruckdatenAkkuDiagramm = New Galnelio.Druck.DruckdatenEigeneSeiten
                             m_DruckdatenAkkuDiagramm.readXml(p_reader)
 
+                        Case "Preiskalkulation_Aufschlag"
+                            Preiskalkulation_Aufschlag = CDec(p_reader.ReadElementString)
+
+                        Case "Preiskalkulation_Rabatt"
+                            Preiskalkulation_Rabatt = CDec(p_reader.ReadElementString)
+
                         Case "Preiskalkulation_ExtraZeile_Preis"
                             Preiskalkulation_ExtraZeile_Preis = CDec(p_reader.ReadElementString)
 

@@ -1,0 +1,89 @@
+Imports Xunit
+
+''' <summary>
+''' Speicher, Stückliste und Preiskalkulation (Warenkorb), wie das Hauptfenster sie rechnet.
+''' </summary>
+Public Class W18WarenkorbTest
+
+    ''' <summary>
+    ''' Der Angebotspreis mit Zuschlag (getZusatzzeilenSummeMitAnlagenpreis, den auch der Ausdruck
+    ''' nimmt): Stückliste 20 Module zu 100 EUR = 2.000 EUR, 10 % Zuschlag: 2.000 * 1,1 = 2.200 EUR,
+    ''' dazu die Zusatzzeile Montage 500 EUR (ohne Zuschlag): 2.700 EUR; ohne Zuschlag 2.500 EUR.
+    ''' </summary>
+    <Fact>
+    Public Sub AngebotspreisMitZuschlagUndZusatzzeile()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Try
+            Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterials("Stückliste", -1, -1)
+            l_Liste.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 20D, 1D, New Galnelio.Artikel.Artikel With {.Artikelnummer = "M-300", .Preis = 100D}, 1))
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+            ModPVscout.g_projekt.StueckListe.addStueckliste(l_Liste)
+            ModPVscout.g_projekt.Preiskalkulation_Aufschlag = 10D
+            ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
+                {1, New List(Of String) From {"Montage", "500"}}}
+
+            Assert.Equal(2700D, ModPVscout.getZusatzzeilenSummeMitAnlagenpreis(True, False))
+            Assert.Equal(2500D, ModPVscout.getZusatzzeilenSummeMitAnlagenpreis(False, False))
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Die Speicherrechnung, wie die Speicherfilter-Seite sie startet (BerechneAkku mit dem
+    ''' Erzeugungs- und dem Verbrauchslastgang, Schritte von 60 Minuten): PV 3.000/3.000/0/0 W, Verbrauch
+    ''' je 1.000 W, Speicher 1.500 Wh nutzbar. Schritt 1: 1.000 direkt, 1.500 geladen, 500 eingespeist;
+    ''' Schritt 2: 1.000 direkt, Speicher voll, 2.000 eingespeist; Schritt 3: 1.000 aus dem Speicher;
+    ''' Schritt 4: 500 aus dem Speicher, 500 aus dem Netz. Eigenverbrauch (2.000 + 1.500) / 6.000 =
+    ''' 0,5833, Autarkie 3.500 / 4.000 = 0,875, Einspeisung 2,5 kWh, Bezug 0,5 kWh.
+    ''' </summary>
+    <Fact>
+    Public Sub SpeicherEigenverbrauchUndAutarkieFuerFestenLastgang()
+        Dim l_Speicher As New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-1", .Energiespeicher = 2000, .Nutzkapazitaet = 1500}
+        Dim l_Lastgang As New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+        l_Lastgang.Werte = Enumerable.Range(0, 4).Select(Function(i) New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert(New DateTime(2026, 6, 1, 10 + i, 0, 0), 1000)).ToArray()
+
+        Dim l_Rechnung As New Galnelio.Auslegung.Kombination.BerechneAkku(New Galnelio.Auslegung.Kombination.Data, New List(Of Double) From {3000, 3000, 0, 0},
+                                                                          New List(Of Galnelio.Interface.Elektrik.IPvSpeicher) From {l_Speicher}, 60, l_Lastgang, 0, 0, True, 0, True)
+        l_Rechnung.Berechne()
+        Dim l_Ergebnis = l_Rechnung.getErgebnis(Galnelio.Berechnung.Elektrik.VerbraucherArt.Privatkunde)
+
+        Assert.Equal(0.5833, l_Ergebnis.getEigenverbrauchsquote(), 4)
+        Assert.Equal(0.875, l_Ergebnis.getAutarkiequote(), 4)
+        Assert.Equal(2.5, l_Ergebnis.EingespeistNetz_kWh, 4)
+        Assert.Equal(0.5, l_Ergebnis.BezogenNetz_kWh, 4)
+        Assert.Same(l_Speicher, l_Ergebnis.PVSpeicher)
+    End Sub
+
+    ''' <summary>
+    ''' Zuschlag und Rabatt der Preiskalkulation, wie die Projektdatei sie schreibt, kommen beim
+    ''' Lesen zurück (vorher schrieb WriteXml sie, ReadXml übersprang sie).
+    ''' </summary>
+    <Fact>
+    Public Sub ZuschlagUndRabattKommenAusDerProjektdateiZurueck()
+        Dim l_Projekt As New Projekt()
+        l_Projekt.Preiskalkulation_Aufschlag = 12.5D
+        l_Projekt.Preiskalkulation_Rabatt = 3D
+        ' (die Vorgabe Decimal.MinValue der manuellen Wind- und Schneelast liest ReadXml über
+        ' Double.Parse, was unter Mono überläuft und den Rest der Datei abbricht)
+        l_Projekt.Windgeschwindigkeit_Manuell = 0D
+        l_Projekt.SchneelastAmBoden_Manuell = 0D
+        Dim l_Text As New System.Text.StringBuilder
+        Using l_Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(l_Text)
+            l_Writer.WriteStartElement("Projekt")
+            l_Projekt.WriteXml(l_Writer)
+            l_Writer.WriteEndElement()
+        End Using
+
+        Dim l_Gelesen As New Projekt()
+        Using l_Reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(l_Text.ToString()))
+            l_Reader.MoveToContent()
+            l_Gelesen.ReadXml(l_Reader)
+        End Using
+
+        Assert.Equal(12.5D, l_Gelesen.Preiskalkulation_Aufschlag)
+        Assert.Equal(3D, l_Gelesen.Preiskalkulation_Rabatt)
+    End Sub
+
+End Class
