@@ -86,4 +86,37 @@ Public Class W18WarenkorbTest
         Assert.Equal(3D, l_Gelesen.Preiskalkulation_Rabatt)
     End Sub
 
+    ''' <summary>
+    ''' Die Seite Kalkulation, wie das Hauptfenster sie anbindet: beim Anzeigen holt sie über das
+    ''' Hauptfenster die Zusatzzeilen und die Summe des Projekts, beim Speichern gibt sie die
+    ''' geänderten Zeilen zurück ins Projekt.
+    ''' </summary>
+    <Fact>
+    Public Sub KalkulationsseiteZeigtUndSpeichertZusatzzeilenDesProjekts()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Try
+            GetType(ModPVscout).GetMethod("initPanelMain", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
+                {1, New List(Of String) From {"Montage", "500"}}}
+            ModPVscout.g_projekt.Preiskalkulation_Summe = 2700D
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                Dim l_Seite As New GUI.Warenkorb.UserPreiskalkulation_PVscout
+                l_Hauptfenster.addHandlers(l_Seite)
+
+                l_Seite.setAktiv()
+                Assert.Equal("Montage", l_Seite.box_text3.Text)
+                Assert.Equal(2700D, Decimal.Parse(l_Seite.lbl_value13.Text))
+
+                l_Seite.box_text4.Text = "Gerüst"
+                l_Seite.SaveMe()
+                Assert.Equal("Gerüst", ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen(2)(0))
+                Assert.Equal("Montage", ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen(1)(0))
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
 End Class

@@ -53,7 +53,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             getProduktfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 0, werte(0), "")
             getPreisfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 1, werte(1), "")
         Next
-        Me.lblSummeWert_EUR.Text = CStr(summe)
+        Me.lbl_value13.Text = CStr(summe)
     End Sub
 
     Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
@@ -69,16 +69,16 @@ Partial Public Class UserPreiskalkulation_PVscout
         For zeile As Integer = 1 To 5
             zeilenExtras.Add(zeile, New List(Of String) From {getProduktfeld(zeile).Text, getPreisfeld(zeile).Text})
         Next
-        Decimal.TryParse(Me.lblSummeWert_EUR.Text, summe)
+        Decimal.TryParse(Me.lbl_value13.Text, summe)
         RaiseEvent setPreiskalkulationWerte(Me, zeilenExtras, summe, m_rabatt)
     End Sub
 
     Private Function getProduktfeld(ByVal p_Zeile As Integer) As Galnelio.Controls.TextBoxMaskedLanguage
-        Return New Galnelio.Controls.TextBoxMaskedLanguage() {txtPos1Produkt, txtPos2Produkt, txtPos3Produkt, txtPos4Produkt, txtPos5Produkt}(p_Zeile - 1)
+        Return New Galnelio.Controls.TextBoxMaskedLanguage() {box_text3, box_text4, box_text5, box_text6, box_text7}(p_Zeile - 1)
     End Function
 
     Private Function getPreisfeld(ByVal p_Zeile As Integer) As Galnelio.Controls.TextBoxMaskedLanguage
-        Return New Galnelio.Controls.TextBoxMaskedLanguage() {txtPos1Preis, txtPos2Preis, txtPos3Preis, txtPos4Preis, txtPos5Preis}(p_Zeile - 1)
+        Return New Galnelio.Controls.TextBoxMaskedLanguage() {box_value3, box_value4, box_value5, box_value6, box_value7}(p_Zeile - 1)
     End Function
 
 End Class
