@@ -94,8 +94,13 @@ Public Class W18WarenkorbTest
     <Fact>
     Public Sub KalkulationsseiteZeigtUndSpeichertZusatzzeilenDesProjekts()
         Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim l_NavigationVorher As Object = l_Navigation.GetValue(Nothing)
+        Dim l_EinstellungenVorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
         Try
-            GetType(ModPVscout).GetMethod("initPanelMain", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+            ' die Firmeneinstellungen des Starts (initPanelMain), aus denen die Seiten ihre Farben lesen
+            If l_NavigationVorher Is Nothing Then GetType(ModPVscout).GetMethod("buildNavigation", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), FirmenEinstellungen)
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
                 {1, New List(Of String) From {"Montage", "500"}}}
@@ -116,6 +121,8 @@ Public Class W18WarenkorbTest
             End Using
         Finally
             ModPVscout.g_projekt = vorher
+            l_Navigation.SetValue(Nothing, l_NavigationVorher)
+            ModPVscout.c_FirmenEinstellungen = l_EinstellungenVorher
         End Try
     End Sub
 
