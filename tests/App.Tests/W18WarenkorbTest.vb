@@ -93,14 +93,7 @@ Public Class W18WarenkorbTest
     ''' </summary>
     <Fact>
     Public Sub KalkulationsseiteZeigtUndSpeichertZusatzzeilenDesProjekts()
-        Dim vorher As Projekt = ModPVscout.g_projekt
-        Dim l_Navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim l_NavigationVorher As Object = l_Navigation.GetValue(Nothing)
-        Dim l_EinstellungenVorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
-        Try
-            ' die Firmeneinstellungen des Starts (initPanelMain), aus denen die Seiten ihre Farben lesen
-            If l_NavigationVorher Is Nothing Then GetType(ModPVscout).GetMethod("buildNavigation", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
-            ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), FirmenEinstellungen)
+        Using l_Start As New W18Start()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
                 {1, New List(Of String) From {"Montage", "500"}}}
@@ -119,11 +112,36 @@ Public Class W18WarenkorbTest
                 Assert.Equal("Gerüst", ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen(2)(0))
                 Assert.Equal("Montage", ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen(1)(0))
             End Using
-        Finally
-            ModPVscout.g_projekt = vorher
-            l_Navigation.SetValue(Nothing, l_NavigationVorher)
-            ModPVscout.c_FirmenEinstellungen = l_EinstellungenVorher
-        End Try
+        End Using
     End Sub
 
+End Class
+
+''' <summary>
+''' Was der Start (initPanelMain) vor dem Hauptfenster anlegt: Tooltip, Navigationstabelle und
+''' Firmeneinstellungen, aus denen die Seiten ihre Farben lesen; Dispose stellt sie und das Projekt
+''' wieder her, wie sie waren (der Start baut die Navigationstabelle nur einmal).
+''' </summary>
+Friend Class W18Start
+    Implements IDisposable
+
+    Private Const c_Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+    Private ReadOnly m_Navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", c_Flags)
+    Private ReadOnly m_NavigationVorher As Object = m_Navigation.GetValue(Nothing)
+    Private ReadOnly m_EinstellungenVorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+    Private ReadOnly m_TooltipVorher As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+    Private ReadOnly m_ProjektVorher As Projekt = ModPVscout.g_projekt
+
+    Public Sub New()
+        If m_TooltipVorher Is Nothing Then GetType(ModPVscout).GetMethod("prepareTooltip", c_Flags).Invoke(Nothing, Nothing)
+        If m_NavigationVorher Is Nothing Then GetType(ModPVscout).GetMethod("buildNavigation", c_Flags).Invoke(Nothing, Nothing)
+        ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", c_Flags).Invoke(Nothing, Nothing), FirmenEinstellungen)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ModPVscout.g_projekt = m_ProjektVorher
+        m_Navigation.SetValue(Nothing, m_NavigationVorher)
+        ModPVscout.c_FirmenEinstellungen = m_EinstellungenVorher
+        ModPVscout.g_infoTip = m_TooltipVorher
+    End Sub
 End Class
