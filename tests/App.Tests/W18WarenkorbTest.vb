@@ -115,7 +115,32 @@ Public Class W18WarenkorbTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Stückliste eines festen Entwurfs, wie die Stücklistenseite sie neu berechnen lässt
+    ''' (Projekt.getStuecklisteByID mit Neuberechnung): ein Dach mit 12 Modulen M-300 zu 300 W, alle
+    ''' verschaltet, gibt die Position M-300 mit 12 Stück; zu
+    ''' 180 EUR je Modul kostet die Liste 12 * 180 = 2.160 EUR.
+    ''' </summary>
+    <Fact>
+    Public Sub StuecklisteEinesFestenEntwurfs()
+        Using l_Start As New W18Start()
+            Dim l_Modul As New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-300", .Preis = 180D, .Pmpp_W = 300}
+            Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung With {.ID = 1, .PVModul = l_Modul, .ListeModulfelder = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)}
+            l_Dach.ListePVModule = Enumerable.Range(0, 12).Select(Function(i) New Galnelio.Dachzeichnung.Data.PVModul With {.IstVerschaltet = True}).ToList()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+
+            Dim l_Liste As Galnelio.Stueckliste.BillOfMaterials = ModPVscout.g_projekt.getStuecklisteByID(-1, -1, True)
+
+            Dim l_Position = Assert.Single(l_Liste.Items)
+            Assert.Equal("M-300", l_Position.Artikel.Artikelnummer)
+            Assert.Equal(12D, l_Position.Anzahl)
+            Assert.Equal(2160D, ModPVscout.g_projekt.calcStuecklisteGesamtpreis(-1, -1, False))
+        End Using
+    End Sub
+
 End Class
+
 
 ''' <summary>
 ''' Was der Start (initPanelMain) vor dem Hauptfenster anlegt: Tooltip, Navigationstabelle und
