@@ -292,10 +292,11 @@ Partial Public Module ModPVscout
         Return g_SettingsApplication.getDefaultSprache()
     End Function
 
-    ' Written from its callers: the project's parts list, which the parts-list view then shows.
+    ' Written from its callers: the project's parts list, which the parts-list view then shows
+    ' (one BillOfMaterials over all roofs and fields, as the view's delegate and the export take it).
     Private Function GetBillOfMaterialFromDBAndSchreibeSieAuf(ByVal p_Projekt As Projekt, ByVal p_Sprache As String, ByVal p_AnzahlDatenbanken As Integer) As Object
         If p_Projekt Is Nothing Then Return Nothing
-        Return p_Projekt.Stückliste
+        Return p_Projekt.getStuecklisteByID(-1, -1)
     End Function
 
     ' Written from its callers: the maker's name as the parts list shows it (the text it is held under).

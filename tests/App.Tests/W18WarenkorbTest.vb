@@ -139,13 +139,42 @@ Public Class W18WarenkorbTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Anzahl ändern in der Direkteingabe (der Dialog ruft fireEventAddArtikelHinzufuegen mit der
+    ''' Differenz): 12 Module M-300 auf 10 gibt über das Hauptfenster eine Differenzposition -2 in der
+    ''' Stückliste des Projekts, zusammen 12 - 2 = 10; die Seite bekommt die Liste neu geschrieben.
+    ''' </summary>
+    <Fact>
+    Public Sub DirekteingabeAendertAnzahlUeberDifferenzposition()
+        Using l_Start As New W18Start()
+            Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterials("Stückliste", -1, -1)
+            l_Liste.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 12D, 1D, New Galnelio.Artikel.Artikel With {.Artikelnummer = "M-300", .Preis = 180D}, -1))
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+            ModPVscout.g_projekt.StueckListe.addStueckliste(l_Liste)
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                Dim l_Seite As New GUI.Warenkorb.UserManuelleBearbeitung
+                l_Hauptfenster.addHandlers(l_Seite)
+
+                l_Seite.fireEventAddArtikelHinzufuegen("M-300", Galnelio.Typ.ArtikelGruppe.PVMODUL, -2D, 1D)
+
+                Dim l_Positionen = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Where(Function(p) p.Artikel.Artikelnummer = "M-300").ToList()
+                Assert.Contains(l_Positionen, Function(p) p.Anzahl = -2D)
+                Assert.Equal(10D, l_Positionen.Sum(Function(p) p.Anzahl))
+                Assert.NotEmpty(l_Seite.lvListe.Items)
+            End Using
+        End Using
+    End Sub
+
 End Class
 
-
 ''' <summary>
-''' Was der Start (initPanelMain) vor dem Hauptfenster anlegt: Tooltip, Navigationstabelle und
-''' Firmeneinstellungen, aus denen die Seiten ihre Farben lesen; Dispose stellt sie und das Projekt
-''' wieder her, wie sie waren (der Start baut die Navigationstabelle nur einmal).
+''' Was der Start vor dem Hauptfenster anlegt (Einstellungen, initPanelMain): Einstellungen,
+''' Tooltip, Navigationstabelle und Firmeneinstellungen, aus denen die Seiten ihre Farben lesen;
+''' Dispose stellt sie, Projekt und Hauptfenster wieder her, wie sie waren (der Start baut die
+''' Navigationstabelle nur einmal).
 ''' </summary>
 Friend Class W18Start
     Implements IDisposable
@@ -156,9 +185,12 @@ Friend Class W18Start
     Private ReadOnly m_EinstellungenVorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
     Private ReadOnly m_TooltipVorher As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
     Private ReadOnly m_ProjektVorher As Projekt = ModPVscout.g_projekt
+    Private ReadOnly m_SettingsVorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
+    Private ReadOnly m_HauptfensterVorher As FrmMain = ModPVscout.g_dlgMain
 
     Public Sub New()
         If m_TooltipVorher Is Nothing Then GetType(ModPVscout).GetMethod("prepareTooltip", c_Flags).Invoke(Nothing, Nothing)
+        If m_SettingsVorher Is Nothing Then ModPVscout.g_SettingsApplication = New Galnelio.Settings
         If m_NavigationVorher Is Nothing Then GetType(ModPVscout).GetMethod("buildNavigation", c_Flags).Invoke(Nothing, Nothing)
         ModPVscout.c_FirmenEinstellungen = CType(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", c_Flags).Invoke(Nothing, Nothing), FirmenEinstellungen)
     End Sub
@@ -168,5 +200,7 @@ Friend Class W18Start
         m_Navigation.SetValue(Nothing, m_NavigationVorher)
         ModPVscout.c_FirmenEinstellungen = m_EinstellungenVorher
         ModPVscout.g_infoTip = m_TooltipVorher
+        ModPVscout.g_SettingsApplication = m_SettingsVorher
+        ModPVscout.g_dlgMain = m_HauptfensterVorher
     End Sub
 End Class
