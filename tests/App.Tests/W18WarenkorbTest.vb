@@ -168,6 +168,27 @@ Public Class W18WarenkorbTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Angebotstext (Dialog aus der Präsentation, eventStarteAngebotstext): der eingegebene Text
+    ''' geht mit OK in die Anwenderdaten des offenen Projekts, aus denen der Ausdruck ihn nimmt.
+    ''' </summary>
+    <Fact>
+    Public Sub AngebotstextGehtMitOkInDieAnwenderdatenDesProjekts()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten
+            Using l_Hauptfenster As New FrmMain()
+                Using l_Dialog As New FrmAngebotstext(l_Hauptfenster)
+                    l_Dialog.tbAngebotstext.Text = "Sehr geehrte Damen und Herren, wir bieten Ihnen an:"
+                    GetType(FrmAngebotstext).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l_Dialog, {l_Dialog, EventArgs.Empty})
+                End Using
+            End Using
+
+            Assert.Equal("Sehr geehrte Damen und Herren, wir bieten Ihnen an:", ModPVscout.getAnwenderdaten().Angebotstext)
+            Assert.Same(ModPVscout.g_projekt.Anwenderdaten, ModPVscout.getAnwenderdaten())
+        End Using
+    End Sub
+
 End Class
 
 ''' <summary>
