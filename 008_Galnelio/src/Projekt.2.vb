@@ -384,11 +384,11 @@ Partial Public Class Projekt
                             Me.Dachausrichtung_Grad = CDec(p_reader.ReadElementString)
 
                         Case "Windgeschwindigkeit_Manuell"
-                            Me.m_Windgeschwindigkeit_Manuell = Double.Parse(p_reader.ReadElementString)
+                            Me.m_Windgeschwindigkeit_Manuell = Decimal.Parse(p_reader.ReadElementString, Globalization.CultureInfo.InvariantCulture)
                         Case "NorddeutschesTiefland"
                             Me.m_NorddeutschesTiefland = CBool(p_reader.ReadElementString)
                         Case "SchneelastAmBoden_Manuell"
-                            Me.m_SchneelastAmBoden_Manuell = Double.Parse(p_reader.ReadElementString)
+                            Me.m_SchneelastAmBoden_Manuell = Decimal.Parse(p_reader.ReadElementString, Globalization.CultureInfo.InvariantCulture)
                         Case "LasteingabeManuell"
                             Me.m_LasteingabeManuell = CBool(p_reader.ReadElementString)
                         Case "SolarManager_In_Warenkorb_legen"

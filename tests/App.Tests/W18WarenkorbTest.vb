@@ -58,17 +58,14 @@ Public Class W18WarenkorbTest
 
     ''' <summary>
     ''' Zuschlag und Rabatt der Preiskalkulation, wie die Projektdatei sie schreibt, kommen beim
-    ''' Lesen zurück (vorher schrieb WriteXml sie, ReadXml übersprang sie).
+    ''' Lesen zurück (vorher schrieb WriteXml sie, ReadXml übersprang sie); die vorher gelesene
+    ''' Vorgabe der manuellen Windlast (Decimal.MinValue) bricht das Lesen nicht mehr ab.
     ''' </summary>
     <Fact>
     Public Sub ZuschlagUndRabattKommenAusDerProjektdateiZurueck()
         Dim l_Projekt As New Projekt()
         l_Projekt.Preiskalkulation_Aufschlag = 12.5D
         l_Projekt.Preiskalkulation_Rabatt = 3D
-        ' (die Vorgabe Decimal.MinValue der manuellen Wind- und Schneelast liest ReadXml über
-        ' Double.Parse, was unter Mono überläuft und den Rest der Datei abbricht)
-        l_Projekt.Windgeschwindigkeit_Manuell = 0D
-        l_Projekt.SchneelastAmBoden_Manuell = 0D
         Dim l_Text As New System.Text.StringBuilder
         Using l_Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(l_Text)
             l_Writer.WriteStartElement("Projekt")
@@ -84,6 +81,7 @@ Public Class W18WarenkorbTest
 
         Assert.Equal(12.5D, l_Gelesen.Preiskalkulation_Aufschlag)
         Assert.Equal(3D, l_Gelesen.Preiskalkulation_Rabatt)
+        Assert.Equal(Decimal.MinValue, l_Gelesen.Windgeschwindigkeit_Manuell)
     End Sub
 
     ''' <summary>
