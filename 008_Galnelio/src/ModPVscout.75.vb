@@ -631,6 +631,8 @@ Module ModPVscout
         Add_FuegeArtiekelzuDifferenzStueckliste(p_frmMain, New FrmMain.FuegeArtiekelzuDifferenzStuecklisteEventHandler(AddressOf g_dlgMain_FuegeArtiekelzuDifferenzStuecklisteundschreibesieaufdieGui))
         Add_holeArtiekelmitArtikelgruppe(p_frmMain, New FrmMain.holeArtiekelmitArtikelgruppeEventHandler(AddressOf g_dlgMain_HoleArtiekelmitArtikelgruppeundschreibesieaufdieGui))
         Add_eventWirtschaftlichkeitsDatenSpeichern(p_frmMain, New FrmMain.eventWirtschaftlichkeitsDatenSpeichernEventHandler(AddressOf g_dlgMain_userWirtschaftlichkeitsDatenSpeichernn))
+        Add_eventStuecklisteStuecklistenExportStart(p_frmMain, New FrmMain.eventStuecklisteStuecklistenExportStartEventHandler(AddressOf stuecklisteStuecklistenExportStart))
+        Add_eventERPExportStart(p_frmMain, New FrmMain.eventERPExportStartEventHandler(AddressOf starteERPExport))
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))

@@ -93,6 +93,8 @@ Public Class W18WarenkorbTest
     Public Sub KalkulationsseiteZeigtUndSpeichertZusatzzeilenDesProjekts()
         Using l_Start As New W18Start()
             ModPVscout.g_projekt = New Projekt()
+            ' ein Projekt ohne Dach (die Preise der Stückliste frischt die Seite je Dach auf)
+            ModPVscout.g_projekt.Daecherliste.Clear()
             ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
                 {1, New List(Of String) From {"Montage", "500"}}}
             ModPVscout.g_projekt.Preiskalkulation_Summe = 2700D
@@ -126,6 +128,7 @@ Public Class W18WarenkorbTest
             Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung With {.ID = 1, .PVModul = l_Modul, .ListeModulfelder = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)}
             l_Dach.ListePVModule = Enumerable.Range(0, 12).Select(Function(i) New Galnelio.Dachzeichnung.Data.PVModul With {.IstVerschaltet = True}).ToList()
             ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Daecherliste.Clear()
             ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
 
             Dim l_Liste As Galnelio.Stueckliste.BillOfMaterials = ModPVscout.g_projekt.getStuecklisteByID(-1, -1, True)
