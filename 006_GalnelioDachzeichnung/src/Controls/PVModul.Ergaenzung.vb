@@ -199,7 +199,15 @@ Partial Class PVModul
         End Get
     End Property
 
+    ''' <summary>Nummer des Moduls auf dem Dach, die AddModul vergibt: seine ID (Item.Equals vergleicht Module nach ihr).</summary>
     Public Property index As Integer
+        Get
+            Return Me.ID
+        End Get
+        Set(ByVal value As Integer)
+            Me.ID = value
+        End Set
+    End Property
 
     Public Property GeneratorEinheit As Object
 
@@ -698,8 +706,17 @@ Partial Class PVModul
         Me.updateImage()
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet das Modul mit dem Bild des Dachs für seine Ausrichtung und Auswahl; updateImage legt es danach
+    ''' aus BackgroundImage in seinen Zwischenspeicher (ein Aufruf von updateImage hier liefe im Kreis).
+    ''' </summary>
     Public Sub drawImage()
-        Me.updateImage()
+        If parentRoofElemente Is Nothing Then Return
+        If m_Hochkant Then
+            Me.BackgroundImage = If(Selected OrElse HasError, parentRoofElemente.ModulbildHochkantSelektiert, parentRoofElemente.ModulbildHochkant)
+        Else
+            Me.BackgroundImage = If(Selected OrElse HasError, parentRoofElemente.ModulbildQuerkantSelektiert, parentRoofElemente.ModulbildQuerkant)
+        End If
     End Sub
 
 
