@@ -79,9 +79,21 @@ Public Class HerstellerGruppeBCTest
         Dim l_basis As New PVscout.BaseGestellsystem.MiveTro()
         l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
                                       Nothing, Nothing, False, Nothing, Nothing, False, 1, 180, 0, False, Nothing, 0)
+        PruefeEinlagigesFeld(l_basis)
+    End Sub
+
+
+    ''' <summary>Spannweitentabelle einer Schiene oder eines Hakens: bis 45°, 1 m Modulhöhe, 1 kN/m² Wind und Schnee 1.3 (m bzw. Haken/m²).</summary>
+    Private Shared Function Tabelle() As Galnelio.Statik.StatikWerteTabelle
+        Return New Galnelio.Statik.StatikWerteTabelle(New System.IO.StringReader("Neigung;Hoehe;Wind;1.0" & vbCrLf & "45;1.0;1.0;1.3" & vbCrLf))
+    End Function
+
+    ' Zwei Schienen von 130 cm bei 47 und 83 cm, Haken an den Sparren bei 20 und 80 cm (4), je Schiene
+    ' 2 End- und 2 Mittelklemmen (Rechnung bei MiveTro_Einlagig).
+    Private Shared Sub PruefeEinlagigesFeld(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem)
         Using l_fenster As New Form()
             Dim l_dach As RoofElemente = Nothing
-            Dim l_bedarf = LegeGestell(l_fenster, l_basis, l_dach)
+            Dim l_bedarf = LegeGestell(l_fenster, p_Basis, l_dach)
 
             Assert.Equal({47.0F, 83.0F}, l_dach.ListeSchienen.Select(Function(s) s.Top_cm).ToArray())
             Assert.All(l_dach.ListeSchienen, Sub(s) Assert.Equal(New SizeF(130, 10), s.RailSize))
@@ -89,6 +101,57 @@ Public Class HerstellerGruppeBCTest
             Assert.Equal(4, l_bedarf.AnzahlEndklemmen_St)
             Assert.Equal(4, l_bedarf.AnzahlMittelklemmen_St)
         End Using
+    End Sub
+
+    ' Zweilagig liegen unter den beiden Modulschienen zwei Grundschienen auf den Sparren bei 20 und
+    ' 80 cm, so hoch wie das Modul (35..95 cm, 60 cm); die Haken sitzen auf ihnen (4).
+    <Fact>
+    Public Sub MiveTro_Zweilagig_legt_Grundschienen_auf_die_Sparren()
+        Dim l_basis As New PVscout.BaseGestellsystem.MiveTro()
+        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
+                                      Nothing, Nothing, False, Nothing, Nothing, False, 1, 180, 0, False, Nothing, 0)
+        Using l_fenster As New Form()
+            Dim l_dach As RoofElemente = Nothing
+            Dim l_bedarf = LegeGestell(l_fenster, l_basis, l_dach)
+
+            Dim l_grund = l_dach.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.Grundschiene)
+            Assert.Equal({19.0F, 79.0F}, l_grund.Select(Function(s) s.Left_cm).ToArray())
+            Assert.All(l_grund, Sub(s) Assert.Equal(New SizeF(10, 60), s.RailSize))
+            Assert.Equal(2, l_dach.ListeSchienen.Count - l_grund.Count)
+            Assert.Equal(4, l_bedarf.AnzahlBefestigungsmittel_St)
+        End Using
+    End Sub
+
+    ' Lanvotra Einlagig, wie GestellsystemManager es für ein Schrägdach erzeugt, mit einem Haken und
+    ' der Schiene "Standard" (Spannweite 1.3 m).
+    <Fact>
+    Public Sub Lanvotra_Einlagig_legt_zwei_Schienen_und_vier_Haken()
+        Dim l_basis As New PVscout.BaseGestellsystem.Lanvotra()
+        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, New Global.Lanvotra.Artikel.Haken(), Nothing, False,
+                                      New Global.Lanvotra.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon"), Nothing, False, Nothing, False)
+        PruefeEinlagigesFeld(l_basis)
+    End Sub
+
+    ' LANNELIA Einlagig: die Schiene nimmt das System selbst aus der Datenbank (kurze Microrail);
+    ' hier wird sie mit ihrer Spannweitentabelle gesetzt.
+    <Fact>
+    Public Sub LANNELIA_Einlagig_legt_zwei_Schienen_und_vier_Haken()
+        Dim l_basis As New PVscout.BaseGestellsystem.LANNELIA()
+        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, New Global.LANNELIA.Artikel.Haken(), Nothing)
+        DirectCast(l_basis.IGestellsystem, PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem).Schienentyp = New Global.LANNELIA.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "LANNELIA_Microrailsystem_M_Kurzx", "Icon")
+        PruefeEinlagigesFeld(l_basis)
+    End Sub
+
+    ' IXRATEC Relay Einlagig, wie GestellsystemManager es für ein Ziegeldach erzeugt (19, Schiene
+    ' "Aluminium"); die Haken je m² liest das Feld aus der Tabelle des Hakens.
+    <Fact>
+    Public Sub IXRATEC_Relay_legt_zwei_Schienen_und_vier_Haken()
+        Dim l_basis As New PVscout.BaseGestellsystem.IXRATEC()
+        Dim l_haken As New Global.IXRATEC.Artikel.Haken()
+        l_haken(Galnelio.Typ.Materialart.Stahl) = Tabelle()
+        l_basis.erzeugeIGestellsystem(Global.IXRATEC.Typ.Gestellsystem.IXRATEC_RELAY_EINLAGIG, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, l_haken, Nothing, False,
+                                      New Global.IXRATEC.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Aluminium", "Icon"), False, 19, 0, 0, Nothing)
+        PruefeEinlagigesFeld(l_basis)
     End Sub
 
 End Class
