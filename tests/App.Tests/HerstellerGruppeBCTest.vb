@@ -154,4 +154,17 @@ Public Class HerstellerGruppeBCTest
         PruefeEinlagigesFeld(l_basis)
     End Sub
 
+    ' RALLATIX Einlagig mit Haken und Schiene aus der Oberfläche (erzeugeIGestellsystem mit dem fertigen
+    ' System); die Haken je m² liest das Feld aus der Tabelle des Hakens.
+    <Fact>
+    Public Sub RALLATIX_Einlagig_legt_zwei_Schienen_und_vier_Haken()
+        Dim l_basis As New PVscout.BaseGestellsystem.RallaTix()
+        Dim l_haken As New Global.RALLATIX.Artikel.Haken()
+        l_haken.StatikWerteTabelle = Tabelle()
+        l_basis.erzeugeIGestellsystem(New PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem(l_haken, Modul(), 0.5D, 0.85D, 30D,
+                                      New Global.RALLATIX.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon"),
+                                      Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, Global.RALLATIX.Typ.Klemmsystem.ALUMINIUM, False, False))
+        PruefeEinlagigesFeld(l_basis)
+    End Sub
+
 End Class
