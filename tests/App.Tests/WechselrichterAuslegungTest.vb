@@ -1,0 +1,130 @@
+Imports Galnelio.Artikel
+Imports Galnelio.Auslegung
+Imports Galnelio.Auslegung.MehrereDaecher.UebergabeParameter
+Imports Galnelio.Datentypen
+Imports Galnelio.Interface.Elektrik
+Imports Xunit
+
+''' <summary>
+''' Die Suche der Auslegung nach Wechselrichterkombinationen (ModPVscout.getKombinationen, wie
+''' calcKombination sie aus dem Auslegungs-Hintergrundprozess aufruft) für ein Projekt mit einem
+''' Dach, darauf 20 Module (256 W, Uoc 40 V, Umpp 32 V, -0,12 V/K; Impp 8 A, +0,004 A/K), bei den
+''' Auslegungstemperaturen -10 °C und 70 °C und einem Leistungsverhältnis von 80 bis 120 %.
+''' </summary>
+Public Class WechselrichterAuslegungTest
+
+    ''' <summary>
+    ''' Wechselrichter mit zwei MPP-Trackern zu je einer Klemme mit 12 A, 4600 VA.
+    ''' </summary>
+    Private Shared Function erzeugeWechselrichter(ByVal p_UdcMax_V As Decimal, ByVal p_UmppMin_V As Decimal) As Global.PVscout.Artikel.Wechselrichter
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.Hersteller = "Hersteller"
+        wr.Artikelnummer = "WR-1"
+        wr.UdcMax_V = p_UdcMax_V
+        wr.UmppMin_V = p_UmppMin_V
+        wr.UmppMax_V = 500D
+        wr.PacNenn_VA = 4600D
+        wr.PacMax_VA = 4600D
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, p_UmppMin_V, 500D, 0D, 0D, Nothing))
+        wr.ListMPPTracker.Add(New MPPTracker(1, 12D, 3000D, 15D, p_UmppMin_V, 500D, 0D, 0D, Nothing))
+        Return wr
+    End Function
+
+    Private Shared Function sucheKombinationen(ByVal p_Wechselrichter As Global.PVscout.Artikel.Wechselrichter) As Kombination.DataList
+        Dim modul As New PVModul()
+        modul.Pmpp_W = 256D
+        modul.Uoc_V = 40D
+        modul.Umpp_V = 32D
+        modul.Isc_A = 8.5D
+        modul.Impp_A = 8D
+        modul.TK_Uoc_VproK = -0.12D
+        modul.TK_Isc_AproK = 0.004D
+        modul.UmaxSystem_V = 1000D
+
+        Dim parameter As New UebergabeParameter_getKombinationen()
+        parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul}}
+        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {p_Wechselrichter}
+        parameter.m_MinLeistungsverhaeltnis_prozent = 80
+        parameter.m_MaxLeistungsverhaeltnis_prozent = 120
+        parameter.m_minTemperatur_gradFuerLeerlauf = -10
+        parameter.m_maxTemperatur_grad = 70
+        parameter.m_Einstrahlung_W_pro_qm = 1000
+
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Dim dach As New Global.PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.ID = 0
+            dach.PVModul = modul
+            dach.Ausrichtung_grad = 180
+            dach.DachNeigung_grad = 30
+            Dim daecher As New DaecherListe()
+            daecher.Add(dach)
+            ModPVscout.g_projekt.Daecherliste = daecher
+
+            Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+            Return CType(suche.Invoke(Nothing, New Object() {parameter}), Kombination.DataList)
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' UdcMax 600 V, MPP ab 200 V. Von Hand: Uoc(-10) = 44,2 V, also höchstens 13 Module je Strang
+    ''' (574,6 V &lt;= 600 V); Umpp(70) = 26,6 V, also mindestens 8 (212,8 V &gt;= 200 V); Impp(70) =
+    ''' 8,18 A: ein Strang je 12-A-Tracker. 20 * 256 W = 5120 W, 5120 / 4600 = 111 %. Die Suche geht vom
+    ''' längsten Strang abwärts: 13 + 7 unterschreitet die 8, also ist 12 + 8 die gefundene Kombination:
+    ''' ein Wechselrichter, 12 Module an Tracker 1, 8 an Tracker 2.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_findet_die_technisch_sinnvolle_Kombination()
+        Dim kombinationen As Kombination.DataList = sucheKombinationen(erzeugeWechselrichter(600D, 200D))
+
+        Dim kombi As Kombination.Data = Assert.Single(kombinationen.getKombinationen())
+        Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
+        Assert.Equal("WR-1", verschaltung.Wechselrichter.Artikelnummer)
+        Assert.Equal(12, verschaltung.getAnzahlModuleAnMPPT(0))
+        Assert.Equal(8, verschaltung.getAnzahlModuleAnMPPT(1))
+        Assert.Equal(5120D, verschaltung.getGesamtPVLeistung_W())
+    End Sub
+
+    ''' <summary>
+    ''' Grenzen, die jede Aufteilung der 20 Module auf die zwei Stränge bricht, geben keine Kombination.
+    ''' Kälteste Temperatur: UdcMax 400 V erlaubt höchstens 9 Module (9 * 44,2 = 397,8 V; 10 geben
+    ''' 442 V), 9 + 9 = 18 &lt; 20. Heißeste Temperatur: MPP ab 280 V verlangt mindestens 11 Module
+    ''' (10 * 26,6 = 266 V &lt; 280 V), 11 + 11 = 22 &gt; 20. Zwei Wechselrichter zu je 10 Modulen (2560 W,
+    ''' 56 % von 4600 VA) unterschreiten die 80 %.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_verwirft_Strangspannung_ueber_und_unter_den_Grenzen()
+        Assert.Empty(sucheKombinationen(erzeugeWechselrichter(400D, 200D)).getKombinationen())
+        Assert.Empty(sucheKombinationen(erzeugeWechselrichter(600D, 280D)).getKombinationen())
+    End Sub
+
+    ''' <summary>
+    ''' Ein Wechselrichter mit einem MPP-Tracker und zwei Klemmen (24 A, DC-Nennleistung 4800 W) geht
+    ''' durch die Suche für einen Tracker (VerschaltungAufEinenMPP). Von Hand: höchstens 13 Module je
+    ''' Strang (wie oben); Impp(70) = 8,18 A, zwei Stränge 16,36 A &lt;= 24 A; Leistungsband 80 bis
+    ''' 120 % von 4800 W = 3840 bis 5760 W. 20 Module gehen nur als 2 Stränge zu 10 (5120 W); ein
+    ''' einzelner Strang (höchstens 13 * 256 = 3328 W) liegt unter dem Band.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_mit_einem_Tracker_legt_zwei_gleiche_Straenge_an()
+        Dim wr As New Global.PVscout.Artikel.Wechselrichter()
+        wr.Hersteller = "Hersteller"
+        wr.Artikelnummer = "WR-2"
+        wr.UdcMax_V = 600D
+        wr.UmppMin_V = 200D
+        wr.UmppMax_V = 500D
+        wr.PacNenn_VA = 4600D
+        wr.PacMax_VA = 4600D
+        wr.PdcNenn_W = 4800D
+        wr.ListMPPTracker.Add(New MPPTracker(2, 24D, 6000D, 30D, 200D, 500D, 0D, 0D, Nothing))
+
+        Dim kombi As Kombination.Data = Assert.Single(sucheKombinationen(wr).getKombinationen())
+        Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
+        Assert.Equal(2, verschaltung.getStringsAmMPPT(0))
+        Assert.Equal(10, verschaltung.getModuleProStringAmMPPT(0))
+    End Sub
+
+End Class
