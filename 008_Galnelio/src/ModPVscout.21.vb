@@ -164,6 +164,8 @@ Partial Public Module ModPVscout
 
         StartStopwatch()
 
+        ' Die mitgelieferte Liste ist leer, solange es ihre Datei nicht gibt (wie bei den PV-Modulen).
+        pMelvaToSpeicherListe = New List(Of Artikel.PvSpeicher)
         Helper.XML.Serialisation(Of List(Of Artikel.PvSpeicher)).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(False), pBenutzerPVSpeicherListeXML, Helper.XML.enumSerialisationType.xtsExtended, False)
         Helper.XML.Serialisation(Of List(Of Artikel.PvSpeicher)).startDeSerialize(pfadLandaNexDatenbanken & c_DateinameDatenbank_PVSpeicher, pMelvaToSpeicherListe, Helper.XML.enumSerialisationType.xtsExtended, False)
         ' Forum storage is merged only when Is_TU_PVForum is False.

@@ -230,17 +230,17 @@ Namespace Galnelio.Controls
 
         ''' <summary>
         ''' Der Wert im Wertfeld als Zahl (der Text TextKeyValue in der aktuellen Kultur; ein Text,
-        ''' der keine Zahl ist, gilt als 0).
+        ''' der keine Zahl ist, gilt als 0). Gesetzt wird eine Zahl oder ein Text (die Designer setzen "").
         ''' </summary>
         <System.ComponentModel.Browsable(False)> _
-        Public Property Value As Decimal
+        Public Property Value As Object
             Get
                 Dim zahl As Decimal
                 Decimal.TryParse(Me.TextKeyValue, zahl)
                 Return zahl
             End Get
-            Set(ByVal value As Decimal)
-                Me.TextKeyValue = value.ToString()
+            Set(ByVal value As Object)
+                Me.TextKeyValue = CStr(value)
             End Set
         End Property
 
