@@ -26,6 +26,7 @@ Partial Public Class FrmAnsprechpartner
 
 		' Dieser Aufruf ist für den Designer erforderlich.
 		InitializeComponent()
+		initSteuerelemente()
 
 		' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 		m_toString = p_toString
