@@ -1,0 +1,112 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Die Editoren unter Bearbeiten → Datenbanken (ModPVscout.21/23): Wechselrichter, Kunden und
+''' Ansprechpartner. Jeder wird angelegt, wie sein Handler in ModPVscout es tut, und mit dessen
+''' Speichern-Handlern verbunden; was die Speichern-Schaltfläche des Editors sichert, steht in der
+''' Benutzerdatenbank, die das Programm beim nächsten Start liest.
+''' </summary>
+Public Class DatenbankEditorTest
+
+    ''' <summary>Hängt die private Methode p_Methode von ModPVscout an das Ereignis p_Ereignis des Editors, wie der Handler es tut.</summary>
+    Private Shared Sub anmelden(ByVal p_Editor As Object, ByVal p_Ereignis As String, ByVal p_Methode As String)
+        Dim l_Ereignis As EventInfo = p_Editor.GetType().GetEvent(p_Ereignis)
+        l_Ereignis.AddEventHandler(p_Editor, [Delegate].CreateDelegate(l_Ereignis.EventHandlerType, GetType(ModPVscout).GetMethod(p_Methode, BindingFlags.NonPublic Or BindingFlags.Static)))
+    End Sub
+
+    ''' <summary>Führt p_Schritt aus und stellt danach die Benutzerdatenbank der Liste von T wieder her, wie sie war.</summary>
+    Private Shared Sub mitBenutzerdatenbank(Of T)(ByVal p_Schritt As Action)
+        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of T)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of T)))
+        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New W20Startzustand()
+        Try
+            ' der Tooltip, den Main vor dem Hauptfenster anlegt (die Schaltflächen der Editoren setzen ihn)
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            p_Schritt()
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+            If l_Vorher Is Nothing Then
+                File.Delete(l_Datei)
+            Else
+                File.WriteAllBytes(l_Datei, l_Vorher)
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ein neuer Wechselrichter mit seinen Pflichtfeldern, mit "Speichern" gesichert, geht über
+    ''' schreibeWRInBenutzerDatenbank an schreibeBenutzerWRInDB und steht in der Benutzerdatenbank,
+    ''' die getBenuterWRDatabase liest.
+    ''' </summary>
+    <Fact>
+    Public Sub NeuerWechselrichter_NachNeustartInDerDatenbank()
+        mitBenutzerdatenbank(Of PVscout.Artikel.Wechselrichter)(
+            Sub()
+                Dim l_Name As String = "WR " & Guid.NewGuid().ToString("N")
+                ' wie g_dlgMain_SetzeDatenbankenWechselrichter
+                Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+                anmelden(l_Frm, "schreibeWRInBenutzerDatenbank", "schreibeBenutzerWRInDB")
+                l_Frm.txtBezeichnung.Text = l_Name
+                l_Frm.txtHersteller.Text = "Hersteller W21"
+                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad, l_Frm.txtAnzahlMPPI}
+                    l_Feld.Text = "50"
+                Next
+
+                l_Frm.buSave.PerformClick()
+
+                Assert.Contains(l_Name, ModPVscout.getBenuterWRDatabase().Select(Function(p_WR) p_WR.ArtikelText.Bezeichnung))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Ein neuer Kunde, auf der Seite "Bearbeiten" eingegeben und mit "Speichern" gesichert, geht
+    ''' über schreibeKundendatenInBenutzerDatenbank an schreibeBenutzerKundendatenInDB und steht in
+    ''' der Benutzerdatenbank, die getBenuterKundendatenDatabase liest.
+    ''' </summary>
+    <Fact>
+    Public Sub NeuerKunde_NachNeustartInDerDatenbank()
+        mitBenutzerdatenbank(Of Galnelio.Kontakt.Kundendaten)(
+            Sub()
+                Dim l_Nummer As String = Guid.NewGuid().ToString("N")
+                ' wie g_dlgMain_SetzeDatenbankenKundendaten
+                Dim l_Frm As New FrmKundendaten(Nothing, "", ModPVscout.getBenuterKundendatenDatabase(), Function(p_Text) p_Text)
+                anmelden(l_Frm, "schreibeKundendatenInBenutzerDatenbank", "schreibeBenutzerKundendatenInDB")
+                l_Frm.userRegisterkarten.setAktive("TAB_EDIT")
+                l_Frm.tbNachname.Text = "Berg"
+                l_Frm.tbVorname.Text = "Eva"
+                l_Frm.mbKundennummer.Text = l_Nummer
+
+                l_Frm.buSave.PerformClick()
+
+                Assert.Contains(l_Nummer, ModPVscout.getBenuterKundendatenDatabase().Select(Function(p_Kunde) p_Kunde.Kundennummer))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Ein neuer Ansprechpartner, mit "Speichern" gesichert, geht über
+    ''' SchreibeAnsprechpartnerListeInBenutzerDatenbank an schreibeBenutzerAnsprechpartnerListeInDB
+    ''' und steht in der Benutzerdatenbank, die getBenuterAnsprechpartnerDatabase liest.
+    ''' </summary>
+    <Fact>
+    Public Sub NeuerAnsprechpartner_NachNeustartInDerDatenbank()
+        mitBenutzerdatenbank(Of Galnelio.Kontakt.Ansprechpartner)(
+            Sub()
+                Dim l_Name As String = "Berg" & Guid.NewGuid().ToString("N")
+                ' wie g_dlgMain_SetzeDatenbankenAnsprechpartner
+                Dim l_Frm As New FrmAnsprechpartner(Nothing, "", ModPVscout.getBenuterAnsprechpartnerDatabase(), Function(p_Text) p_Text, True)
+                anmelden(l_Frm, "SchreibeAnsprechpartnerListeInBenutzerDatenbank", "schreibeBenutzerAnsprechpartnerListeInDB")
+                l_Frm.userRegisterkarten.setAktive("TAB_EDIT")
+                l_Frm.labNachName.Text = l_Name
+                l_Frm.labVorName.Text = "Eva"
+
+                l_Frm.buSave.PerformClick()
+
+                Assert.Contains(ModPVscout.getBenuterAnsprechpartnerDatabase(), Function(p_Partner) p_Partner.getName().Contains(l_Name))
+            End Sub)
+    End Sub
+
+End Class
