@@ -109,4 +109,46 @@ Public Class DatenbankEditorTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Bearbeiten → Datenbanken im Hauptfenster: die Menüpunkte für Speicher, Wechselrichter, Kunden
+    ''' und Ansprechpartner zeigen ihren Editor (er wird geschlossen, wie ein Benutzer ihn schließt).
+    ''' </summary>
+    <Fact>
+    Public Sub EditorenOeffnenAusDemMenue()
+        Dim l_AltFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim l_AltProjekt As Projekt = ModPVscout.g_projekt
+        Dim l_AltFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim l_AltTip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Navigation As FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim l_AltNavigation As Object = l_Navigation.GetValue(Nothing)
+        Dim l_Gezeigt As New List(Of String)
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            l_Navigation.SetValue(Nothing, Nothing)
+            Assert.True(ModPVscout.HauptfensterAnlegen())
+            Using l_Schliessen As New System.Windows.Forms.Timer With {.Interval = 200}
+                AddHandler l_Schliessen.Tick, Sub()
+                                                  For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                      If l_Form.Modal Then
+                                                          l_Gezeigt.Add(l_Form.GetType().Name)
+                                                          l_Form.Close()
+                                                      End If
+                                                  Next
+                                              End Sub
+                l_Schliessen.Start()
+                For Each l_Punkt As System.Windows.Forms.ToolStripMenuItem In {ModPVscout.g_dlgMain.mIBearbeitenDatenbankenPVSpeicher, ModPVscout.g_dlgMain.mIBearbeitenDatenbankenWechselrichter, ModPVscout.g_dlgMain.mIBearbeitenDatenbankenKundendaten, ModPVscout.g_dlgMain.mIBearbeitenDatenbankenAnsprechpartner}
+                    l_Punkt.PerformClick()
+                Next
+            End Using
+            Assert.Equal({"FrmPVSpeicher", "FrmWechselrichter", "FrmKundendaten", "FrmAnsprechpartner"}, l_Gezeigt)
+        Finally
+            If ModPVscout.g_dlgMain IsNot Nothing AndAlso ModPVscout.g_dlgMain IsNot l_AltFenster Then ModPVscout.g_dlgMain.Dispose()
+            ModPVscout.g_dlgMain = l_AltFenster
+            ModPVscout.g_projekt = l_AltProjekt
+            ModPVscout.c_FirmenEinstellungen = l_AltFirma
+            ModPVscout.g_infoTip = l_AltTip
+            l_Navigation.SetValue(Nothing, l_AltNavigation)
+        End Try
+    End Sub
+
 End Class
