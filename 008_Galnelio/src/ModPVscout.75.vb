@@ -627,6 +627,14 @@ Module ModPVscout
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
         Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
+        AddStandortChanged(p_frmMain, New FrmMain.StandortChangedEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
+        AddLieferantChanged(p_frmMain, New FrmMain.LieferantChangedEventHandler(AddressOf g_dlgMain_UserStandort_LieferantChanged))
+        Add_LeseKundenDatenVonGui(p_frmMain, New FrmMain.LeseKundenDatenVonGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_holeWerteVonGui))
+        Add_SchreibeKundenDatenAufGui(p_frmMain, New FrmMain.SchreibeKundenDatenAufGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_SchreibeWerteAufGui))
+        Add_KundenDatenZuProjektDaten(p_frmMain, New FrmMain.KundenDatenZuProjektDatenEventHandler(AddressOf g_dlgMain_UserKundenDaten_KundenDatenZuProjektDaten))
+        Add_LeseProjektDatenVonGui(p_frmMain, New FrmMain.LeseProjektDatenVonGuiEventHandler(AddressOf g_dlgMain_UserProjekt_holeWerteVonGui))
+        Add_SchreibeProjektDatenAufGui(p_frmMain, New FrmMain.SchreibeProjektDatenAufGuiEventHandler(AddressOf g_dlgMain_UserProjekt_SchreibeWerteAufGui))
+        Add_ProjektDatenZuKundenDaten(p_frmMain, New FrmMain.ProjektDatenZuKundenDatenEventHandler(AddressOf g_dlgMain_UserProjektdaten_ProjektDatenZuKundenDaten))
         AddHandler p_frmMain.DoHistoryNextFrmMain, AddressOf DoHistoryNextFrmMain
         AddHandler p_frmMain.DoHistoryPreFrmMain, AddressOf DoHistoryPreFrmMain
     End Sub

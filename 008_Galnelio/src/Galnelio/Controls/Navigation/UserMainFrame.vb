@@ -35,6 +35,7 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(userStandort1, "")
             Me.Controls.Add(userStandort1)
             Me.add("", userStandort1)
+            p_frmMain.addHandlers(userStandort1)
 
             ' The consumption page exists only when that feature is active, so code using
             ' userVerbrauch1 must allow for Nothing.
@@ -49,11 +50,13 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(userKundendaten1, "userKundendaten1")
             Me.Controls.Add(userKundendaten1)
             Me.add("userKundendaten1", userKundendaten1)
+            p_frmMain.addHandlers(userKundendaten1)
 
             userProjektdaten1 = New Global.UserProjektdaten
             setzeStandardWerte(userProjektdaten1, "userProjektdaten1")
             Me.Controls.Add(userProjektdaten1)
             Me.add("userProjektdaten1", userProjektdaten1)
+            p_frmMain.addHandlers(userProjektdaten1)
 
             userVorschlagWRAuslegung1 = New GUI.Auslegung.UserAuslegung
             setzeStandardWerte(userVorschlagWRAuslegung1, "userVorschlagWRAuslegung1")

@@ -1,0 +1,107 @@
+Imports System.IO
+Imports Galnelio.Helper.XML
+Imports Xunit
+
+''' <summary>
+''' Die Masken des Reiters "Projekt" (Kunden- und Projektdaten), wie das Hauptfenster sie anbindet
+''' (FrmMain.addHandlers, ModPVscout.HauptfensterEventsAnbinden): ihre Eingaben landen im Projekt,
+''' das Projekt wird gespeichert und wieder geöffnet wie SaveProject und OpenProject es tun.
+''' </summary>
+Public Class ProjektdatenMaskenTest
+
+    ''' <summary>
+    ''' Die Firmeneinstellungen, aus denen die Steuerelemente des Hauptfensters ihre Farben lesen, wie
+    ''' der Start sie vor dem Hauptfenster anlegt (initPanelMain: Tooltip, Navigation, Einstellungen); gibt
+    ''' die vorigen zurück.
+    ''' </summary>
+    Private Shared Function startEinstellungen() As FirmenEinstellungen
+        Dim vorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        GetType(ModPVscout).GetMethod("prepareTooltip", privat).Invoke(Nothing, Nothing)
+        If GetType(ModPVscout).GetField("navigationsItemListe", privat).GetValue(Nothing) Is Nothing Then
+            GetType(ModPVscout).GetMethod("buildNavigation", privat).Invoke(Nothing, Nothing)
+        End If
+        ModPVscout.c_FirmenEinstellungen = DirectCast(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", privat).Invoke(Nothing, Nothing), FirmenEinstellungen)
+        Return vorher
+    End Function
+
+    ''' <summary>Speichert g_projekt wie SaveProject und liest es wie OpenProject wieder.</summary>
+    Private Shared Function gespeichertUndGeoeffnet() As Projekt
+        Dim datei As String = Path.Combine(Path.GetTempPath(), "w11_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Try
+            Assert.True(Serialisierer.Speichere(datei, ModPVscout.g_projekt, enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+            Dim gelesen As Projekt = Nothing
+            Serialisation(Of Projekt).startDeSerialize(datei, gelesen, enumSerialisationType.verschluesselt, False)
+            Return gelesen
+        Finally
+            File.Delete(datei)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Der Kunde, auf der Kundenmaske eingegeben: beim Verlassen der Maske (setDeaktiv) geht er
+    ''' über das Hauptfenster (LeseKundenDatenVonGui) in den Hauptkunden des Projekts und steht
+    ''' nach Speichern und Öffnen wieder darin; die Maske zeigt ihn beim nächsten Öffnen.
+    ''' </summary>
+    <Fact>
+    Public Sub Kunde_AufDerMaske_ImGespeichertenProjekt()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim einstellungen As FirmenEinstellungen = startEinstellungen()
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain(), maske As New UserKundendaten(), wieder As New UserKundendaten()
+                ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                hauptfenster.addHandlers(maske)
+                hauptfenster.addHandlers(wieder)
+                maske.labName.Text = "Berger"
+                maske.labVorName.Text = "Anna"
+                maske.labCity.Text = "Freiburg"
+                maske.labKundenNr.Text = "K-1042"
+                maske.setDeaktiv()
+
+                ModPVscout.g_projekt = gespeichertUndGeoeffnet()
+                Assert.Equal("Berger", ModPVscout.g_projekt.HauptKunde.Name)
+                Assert.Equal("Anna", ModPVscout.g_projekt.HauptKunde.VorName)
+                Assert.Equal("Freiburg", ModPVscout.g_projekt.HauptKunde.Ort)
+                Assert.Equal("K-1042", ModPVscout.g_projekt.HauptKunde.Kundennummer)
+
+                wieder.ReloadMe()
+                Assert.Equal("Berger", wieder.labName.Text)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorher
+            ModPVscout.c_FirmenEinstellungen = einstellungen
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Die Projektdaten, auf der Projektdatenmaske eingegeben: SaveMe (das Speichern der aktiven
+    ''' Maske) gibt sie über das Hauptfenster ins Projekt; nach Speichern und Öffnen stehen
+    ''' Projektnummer, Projektname und Ort darin.
+    ''' </summary>
+    <Fact>
+    Public Sub Projektdaten_AufDerMaske_ImGespeichertenProjekt()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim einstellungen As FirmenEinstellungen = startEinstellungen()
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain(), maske As New UserProjektdaten()
+                ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                hauptfenster.addHandlers(maske)
+                maske.txtProjektnummer.Text = "P-2026-17"
+                maske.labProjektname.Text = "Dach Lindenweg"
+                maske.tbOrt.Text = "Freiburg"
+                maske.SaveMe()
+
+                ModPVscout.g_projekt = gespeichertUndGeoeffnet()
+                Assert.Equal("P-2026-17", ModPVscout.g_projekt.ProjektDaten.Projektnummer)
+                Assert.Equal("Dach Lindenweg", ModPVscout.g_projekt.ProjektDaten.Projektname)
+                Assert.Equal("Freiburg", ModPVscout.g_projekt.ProjektDaten.Ort)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorher
+            ModPVscout.c_FirmenEinstellungen = einstellungen
+        End Try
+    End Sub
+
+End Class
