@@ -238,9 +238,10 @@ Partial Public Module ModPVscout
         Return g_projekt.getName
     End Function
 
-    ' Written from its callers: a navigation step chosen shows its screen in the main window.
+    ' Written from its callers: the main window reports a screen it has just shown (SelectedIDChanged);
+    ' the step enters the history (DoHistoryNextFrmMain suppresses this while it steps through it).
     Private Sub G_dlgMain_NeueAuswahl(ByVal p_selectedID As Object)
-        g_dlgMain.ShowUserCtrl(CStr(p_selectedID), False)
+        addToHistory(CStr(p_selectedID))
     End Sub
 
     ' Written from its callers (SaveProjektAktuelitaet): the last call named in the save question.

@@ -39,6 +39,44 @@ Public Class ProjektdatenMaskenTest
     End Function
 
     ''' <summary>
+    ''' Die Navigationsschritte "Standort" und "Kundendaten" (ctrlName aus buildNavigation) zeigen im
+    ''' Hauptfenster, das seine Masken angelegt hat (initUserControls), die Standort- und die
+    ''' Kundenmaske; die Meldung des Inhaltsbereichs (SelectedIDChanged) trägt jeden Schritt in den
+    ''' Verlauf ein, statt die Maske erneut zu zeigen (das lief endlos).
+    ''' </summary>
+    <Fact>
+    Public Sub Masken_OeffnenVomNavigationsschritt()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim vorherFenster As FrmMain = ModPVscout.g_dlgMain
+        Dim einstellungen As FirmenEinstellungen = startEinstellungen()
+        Dim verlauf As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_history", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim zaehler As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_historyCounter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim vorherVerlauf As Object = verlauf.GetValue(Nothing)
+        Dim vorherZaehler As Object = zaehler.GetValue(Nothing)
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            verlauf.SetValue(Nothing, Nothing)
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                hauptfenster.navUserMainFrameUserContainer.initUserControls()
+                ' der Schritt "Standort" nennt die Maske ohne Namen
+                hauptfenster.ShowUserCtrl("", False)
+                Assert.IsType(Of UserStandort)(hauptfenster.AktivesModul)
+                hauptfenster.ShowUserCtrl("Kundendaten", False)
+                Assert.IsType(Of UserKundendaten)(hauptfenster.AktivesModul)
+                Assert.Equal({"", "Kundendaten"}, DirectCast(verlauf.GetValue(Nothing), ArrayList).ToArray())
+            End Using
+        Finally
+            verlauf.SetValue(Nothing, vorherVerlauf)
+            zaehler.SetValue(Nothing, vorherZaehler)
+            ModPVscout.g_dlgMain = vorherFenster
+            ModPVscout.g_projekt = vorher
+            ModPVscout.c_FirmenEinstellungen = einstellungen
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Der Kunde, auf der Kundenmaske eingegeben: beim Verlassen der Maske (setDeaktiv) geht er
     ''' über das Hauptfenster (LeseKundenDatenVonGui) in den Hauptkunden des Projekts und steht
     ''' nach Speichern und Öffnen wieder darin; die Maske zeigt ihn beim nächsten Öffnen.

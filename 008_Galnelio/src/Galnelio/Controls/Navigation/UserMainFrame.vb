@@ -479,8 +479,10 @@ Partial Public Class UserMainFrame
         If m_speicherOptimiert = True Then
             Me.Elements.Clear()
         End If
-        ' Hashtable.Add throws ArgumentException when the key is already present, the empty string
-        ' included, so each key can be registered only once.
+        ' Several screens are registered without a name (key ""); a key already taken would make
+        ' Hashtable.Add throw and end initUserControls, so such a screen is registered under its
+        ' type name, by which setAktive finds it as well.
+        If Me.Elements.ContainsKey(key) Then key = item.GetType().FullName
         Me.Elements.Add(key, item)
     End Sub
 
@@ -499,6 +501,9 @@ Partial Public Class UserMainFrame
             End If
         Next
         If aktiv Is Nothing Then Exit Sub
+        ' The listeners of SelectedIDChanged show the reported screen again (gotoPage,
+        ' G_dlgMain_NeueAuswahl); the screen already shown is not shown and reported once more.
+        If aktiv Is Me.SelectedElement Then Exit Sub
         For Each eintrag As DictionaryEntry In Me.Elements
             If eintrag.Value IsNot aktiv Then CType(eintrag.Value, Control).Visible = False
         Next
