@@ -9,21 +9,30 @@ Imports Xunit
 ''' </summary>
 Public Class ProjektdatenMaskenTest
 
+    Private Shared ReadOnly privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+    Private Shared vorherNavigation As Object
+
     ''' <summary>
     ''' Die Firmeneinstellungen, aus denen die Steuerelemente des Hauptfensters ihre Farben lesen, wie
-    ''' der Start sie vor dem Hauptfenster anlegt (initPanelMain: Tooltip, Navigation, Einstellungen); gibt
-    ''' die vorigen zurück.
+    ''' der Start sie vor dem Hauptfenster anlegt (initPanelMain: Tooltip, Navigation, Einstellungen);
+    ''' gibt die vorigen zurück, endeEinstellungen setzt sie und die Navigation wieder.
     ''' </summary>
     Private Shared Function startEinstellungen() As FirmenEinstellungen
         Dim vorher As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
-        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim navigation As Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", privat)
+        vorherNavigation = navigation.GetValue(Nothing)
         GetType(ModPVscout).GetMethod("prepareTooltip", privat).Invoke(Nothing, Nothing)
-        If GetType(ModPVscout).GetField("navigationsItemListe", privat).GetValue(Nothing) Is Nothing Then
+        If vorherNavigation Is Nothing Then
             GetType(ModPVscout).GetMethod("buildNavigation", privat).Invoke(Nothing, Nothing)
         End If
         ModPVscout.c_FirmenEinstellungen = DirectCast(GetType(ModPVscout).GetMethod("doStandardEinstellungenLANDANEX", privat).Invoke(Nothing, Nothing), FirmenEinstellungen)
         Return vorher
     End Function
+
+    Private Shared Sub endeEinstellungen(ByVal p_vorher As FirmenEinstellungen)
+        ModPVscout.c_FirmenEinstellungen = p_vorher
+        GetType(ModPVscout).GetField("navigationsItemListe", privat).SetValue(Nothing, vorherNavigation)
+    End Sub
 
     ''' <summary>Speichert g_projekt wie SaveProject und liest es wie OpenProject wieder.</summary>
     Private Shared Function gespeichertUndGeoeffnet() As Projekt
@@ -49,8 +58,8 @@ Public Class ProjektdatenMaskenTest
         Dim vorher As Projekt = ModPVscout.g_projekt
         Dim vorherFenster As FrmMain = ModPVscout.g_dlgMain
         Dim einstellungen As FirmenEinstellungen = startEinstellungen()
-        Dim verlauf As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_history", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim zaehler As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_historyCounter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim verlauf As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_history", privat)
+        Dim zaehler As Reflection.FieldInfo = GetType(ModPVscout).GetField("g_historyCounter", privat)
         Dim vorherVerlauf As Object = verlauf.GetValue(Nothing)
         Dim vorherZaehler As Object = zaehler.GetValue(Nothing)
         Try
@@ -72,7 +81,7 @@ Public Class ProjektdatenMaskenTest
             zaehler.SetValue(Nothing, vorherZaehler)
             ModPVscout.g_dlgMain = vorherFenster
             ModPVscout.g_projekt = vorher
-            ModPVscout.c_FirmenEinstellungen = einstellungen
+            endeEinstellungen(einstellungen)
         End Try
     End Sub
 
@@ -108,7 +117,7 @@ Public Class ProjektdatenMaskenTest
             End Using
         Finally
             ModPVscout.g_projekt = vorher
-            ModPVscout.c_FirmenEinstellungen = einstellungen
+            endeEinstellungen(einstellungen)
         End Try
     End Sub
 
@@ -138,7 +147,7 @@ Public Class ProjektdatenMaskenTest
             End Using
         Finally
             ModPVscout.g_projekt = vorher
-            ModPVscout.c_FirmenEinstellungen = einstellungen
+            endeEinstellungen(einstellungen)
         End Try
     End Sub
 
