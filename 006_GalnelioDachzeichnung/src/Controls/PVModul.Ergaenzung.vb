@@ -699,7 +699,7 @@ Partial Class PVModul
     End Sub
 
     Public Sub drawImage()
-        Me.updateImage()
+        Me.RedrawImage()
     End Sub
 
 
@@ -867,7 +867,7 @@ Partial Class PVModul
     End Sub
 
     Public Sub updateImageStrangverschaltung()
-        Me.updateImage()
+        Me.drawStrangverschaltung()
     End Sub
 
 

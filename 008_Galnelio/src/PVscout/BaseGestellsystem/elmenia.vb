@@ -66,7 +66,7 @@ Public Class elmenia
 
     Overrides ReadOnly Property TypeGestellsystemGUI As System.Type
         Get
-            Stop
+            Return GetType(Global.elmenia.GUI.UserGestellsystemAuslastung)
         End Get
     End Property
 

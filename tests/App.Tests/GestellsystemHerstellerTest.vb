@@ -1,0 +1,129 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports PVscout.Gestellsystem
+Imports Xunit
+
+''' <summary>
+''' Die Gestellsysteme der Hersteller LANDANEX, Renvotro, Zenlalio und elmenia auf einem Satteldach:
+''' der Auswahlrahmen findet den Bildschirm des Herstellers, der Hersteller baut sein System wie
+''' der GestellsystemManager es für ein Dach tut, die Modulfelder der Dachzeichnung legen Schienen
+''' und zählen die Klemmen in die Bedarfsliste.
+''' </summary>
+Public Class GestellsystemHerstellerTest
+
+    ''' <summary>
+    ''' Ein Satteldach 1800 x 1100 mm (klein, wie PVGeneratorTest es für Mono braucht), Ziegel,
+    ''' Sparren, 30°; das Gestellsystem so erzeugt, wie GestellsystemManager.erzeugeGestellsystem
+    ''' es für den Hersteller tut; darauf eine Reihe aus 4 Modulen 400 x 600 mm (hochkant) ab der
+    ''' linken unteren Ecke; jedes Modulfeld legt sein Gestell in die Dachelemente.
+    ''' </summary>
+    Private Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe) As List(Of Controls.Rail)
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+            daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            daten.DachNeigung_grad = 30
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            Dim args As Object() = {p_Basis, daten}
+            daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
+            daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)),
+                New RoofPoint(1, "", New PointF(1800, 0)),
+                New RoofPoint(2, "", New PointF(1800, 1100)),
+                New RoofPoint(3, "", New PointF(0, 1100))}
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            ' 1 cm je Bildpunkt, wie die Zeichnung es beim Anzeigen setzt
+            dach.SizeInCM = New Size(180, 110)
+            dach.UpdateFactor(New Size(190, 120), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            Assert.Equal(4, CInt(dach.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)))
+
+            ' wie UserDachZeichnung.erstelleStatischeModulfelder und GestellsystemeMitIModulfeldBerechnen
+            Dim basis As PVscout.Dachzeichnung.BaseGestellsystem = daten.BaseGestellsystem
+            Dim vorlage = CType(CType(daten.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem).IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim felder = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule,
+                                                                     basis.getAbstandPVModuleVertikal_mm(True, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(True, daten.PVModul) / 1000,
+                                                                     basis.getAbstandPVModuleVertikal_mm(False, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(False, daten.PVModul) / 1000,
+                                                                     dach, 0)
+            r_Bedarf = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+            For Each feld In felder
+                feld.setzeGestellsystem()
+                feld.setzeGestellsystemInRoofelemente(dach.RoofElemente, r_Bedarf)
+            Next
+            Return New List(Of Controls.Rail)(dach.RoofElemente.ListeSchienen)
+        End Using
+    End Function
+
+    ' Rechnung für alle vier: die Hersteller geben keinen Modulabstand (0 mm), die Zeichnung legt
+    ' die Module Kante an Kante; ein Modulfeld fasst nur Module mit Abstand > 0 zusammen, so wird
+    ' jedes Modul ein eigenes Feld. Je Feld 2 Schienen quer, 20 % der Modulhöhe eingerückt:
+    ' 350 + 120 = 470 mm und 950 - 120 = 830 mm (Oberkante 47 und 83 cm); je Schiene
+    ' Modulbreite + 2 Endklemmabstände; je Feld 4 Endklemmen, keine Mittelklemme.
+    Private Shared Sub PruefeSchienen(ByVal p_Schienen As List(Of Controls.Rail), ByVal p_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, ByVal p_Laenge_cm As Single)
+        Assert.Equal(8, p_Schienen.Count)
+        Assert.All(p_Schienen, Sub(s) Assert.Equal(New SizeF(p_Laenge_cm, 10), s.RailSize))
+        Assert.Equal({47.0F, 83.0F}, p_Schienen.Select(Function(s) s.Top_cm).Distinct().OrderBy(Function(y) y).ToArray())
+        Assert.Equal(16, p_Bedarf.AnzahlEndklemmen_St)
+        Assert.Equal(0, p_Bedarf.AnzahlMittelklemmen_St)
+    End Sub
+
+    ' LANDANEX Klemmsystem einlagig (der Vorgabe-Weg getDefaultGestellsystem für ein Schrägdach):
+    ' Endklemmabstand 25 mm, Schiene 400 + 2 * 25 = 450 mm, ab -25 mm.
+    <Fact>
+    Public Sub LANDANEX_Klemmsystem_legt_je_Modulfeld_zwei_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Dim schienen = Lege(New PVscout.BaseGestellsystem.LANDANEX(), bedarf)
+        PruefeSchienen(schienen, bedarf, 45)
+        Assert.Equal({-2.5F, 37.5F, 77.5F, 117.5F}, schienen.Select(Function(s) s.Left_cm).Distinct().ToArray())
+    End Sub
+
+    ' Renvotro einlagig (Haken "Triton"): Endklemmabstand 30 mm, Schiene 400 + 60 = 460 mm.
+    <Fact>
+    Public Sub Renvotro_Einlagig_legt_je_Modulfeld_zwei_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        PruefeSchienen(Lege(New PVscout.BaseGestellsystem.Renvotro(), bedarf), bedarf, 46)
+    End Sub
+
+    ' Zenlalio einlagig (Haken "Einlagig Standard"): Schiene 460 mm.
+    <Fact>
+    Public Sub Zenlalio_Einlagig_legt_je_Modulfeld_zwei_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        PruefeSchienen(Lege(New PVscout.BaseGestellsystem.Zenlalio(), bedarf), bedarf, 46)
+    End Sub
+
+    ' elmenia einlagig (Haken "U 50/20/2", Belegung jeder Sparren): Schiene 460 mm.
+    <Fact>
+    Public Sub elmenia_Einlagig_legt_je_Modulfeld_zwei_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        PruefeSchienen(Lege(New PVscout.BaseGestellsystem.elmenia(), bedarf), bedarf, 46)
+    End Sub
+
+    ''' <summary>
+    ''' Der Auswahlrahmen (FrmGestellsystem.comboGestellsystemHersteller_SelectedIndexChanged)
+    ''' erzeugt den Bildschirm des gewählten Herstellers aus TypeGestellsystemGUI mit
+    ''' Activator.CreateInstance: jeder der vier nennt einen Typ mit öffentlichem Konstruktor ohne
+    ''' Argumente, der IUserGestellsystemTyp ist. Für ein Ziegel-Satteldach bietet der Rahmen
+    ''' LANDANEX an (getMoeglicheTypen führt nur dessen Systeme).
+    ''' </summary>
+    <Fact>
+    Public Sub Auswahlrahmen_findet_den_Bildschirm_jedes_Herstellers()
+        For Each basis As PVscout.Dachzeichnung.BaseGestellsystem In {New PVscout.BaseGestellsystem.LANDANEX(), New PVscout.BaseGestellsystem.Renvotro(), New PVscout.BaseGestellsystem.Zenlalio(), New PVscout.BaseGestellsystem.elmenia()}
+            Dim typ As Type = basis.TypeGestellsystemGUI
+            Assert.NotNull(typ)
+            Assert.True(GetType(Galnelio.IUserGestellsystemTyp).IsAssignableFrom(typ), typ.FullName)
+            Assert.NotNull(typ.GetConstructor(Type.EmptyTypes))
+        Next
+        Dim angeboten = GestellsystemManager.getAlleGestellsystemHersteller(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
+        Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(Assert.Single(angeboten))
+    End Sub
+
+End Class
