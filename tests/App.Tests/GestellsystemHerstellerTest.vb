@@ -126,4 +126,33 @@ Public Class GestellsystemHerstellerTest
         Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(Assert.Single(angeboten))
     End Sub
 
+    ''' <summary>
+    ''' Schnee- und Windlast, mit denen der GestellsystemManager jedes Herstellersystem baut
+    ''' (Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2 über die Lastberechnung 003): ein
+    ''' Standort in Deutschland (Vorgabe EU/DE000, Norm "de" aus der Tabelle cultureinfo),
+    ''' Schneelastzone 2, Windzone 2, ohne Ortsangabe 0 m über NN, Dach 5 m hoch.
+    ''' Schnee: s_k = 0,25 + 1,91 * ((0 + 140) / 760)² = 0,315, Mindestwert Zone 2: 0,85 kN/m².
+    ''' Wind: vereinfachtes Verfahren, Windzone 2, Gebäude bis 10 m: q = 0,65 kN/m².
+    ''' </summary>
+    <Fact>
+    Public Sub Lasten_des_Standorts_fuer_das_Gestellsystem()
+        Dim vorher = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort(String.Empty)
+            ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
+            ModPVscout.g_projekt.Windlastzone = Galnelio.Standort.Typ.Windlastzone.WLZ_DE_2
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.DachNeigung_grad = 30
+
+            Dim lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(ModPVscout.g_projekt, dach)
+
+            Assert.Equal(0.85D, lasten.Item1)
+            Assert.Equal(0.65D, lasten.Item2)
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
 End Class
