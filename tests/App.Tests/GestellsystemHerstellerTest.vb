@@ -155,4 +155,40 @@ Public Class GestellsystemHerstellerTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Der Dialog des Gestellsystems für das aktuelle Dach (ein neues Ziegel-Satteldach): setAktiv
+    ''' baut die Liste der Hersteller, wählt den ersten (LANDANEX), und die Auswahl setzt dessen
+    ''' Bildschirm in den Dialog, der aus seinen Vorgaben ein System baut; ohne gewählten Typ ist
+    ''' das das Einlegesystem einlagig (LANDANEX.erzeugeIGestellsystem für den Typ Nothing).
+    ''' </summary>
+    <Fact>
+    Public Sub Dialog_waehlt_den_Hersteller_und_baut_sein_System()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.DachNeigung_grad = 30
+            dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(dach)
+            ModPVscout.setzeSelektiertesDachID(dach.ID)
+            Using dialog As New FrmGestellsystem()
+                dialog.Dachart = dach.Dachart
+                dialog.PVModul = dach.PVModul
+                dialog.Projekt = ModPVscout.g_projekt
+
+                dialog.setAktiv()
+
+                Assert.Single(dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)())
+                Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(dialog.Gestellsystem)
+                Assert.IsType(Of LANDANEX.Gestellsystem.EinlegesystemEinlagig)(dialog.Gestellsystem.IGestellsystem)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
 End Class

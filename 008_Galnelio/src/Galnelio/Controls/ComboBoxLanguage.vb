@@ -235,11 +235,11 @@ Public Class ComboBoxLanguage
     End Function
 
     <Obsolete("Bitte nur SelectedTextKeyChanged verweden!")>
-    Private Sub ComboBoxLang_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBoxLang_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MyBase.SelectedIndexChanged
         RaiseEvent SelectedTextKeyChanged(sender, Me.SelectedTextKey)
     End Sub
 
-    Private Sub ComboBox_SelectedIndexChanged(p_sender As Object, p_e As EventArgs)
+    Private Sub ComboBox_SelectedIndexChanged(p_sender As Object, p_e As EventArgs) Handles MyBase.SelectedIndexChanged
         If Not m_InsideSetLanguage Then
             RaiseEvent SelectedIndexChanged(p_sender, p_e)
         End If
