@@ -159,7 +159,8 @@ Public Class GestellsystemHerstellerTest
     ''' Der Dialog des Gestellsystems für das aktuelle Dach (ein neues Ziegel-Satteldach): setAktiv
     ''' baut die Liste der Hersteller, wählt den ersten (LANDANEX), und die Auswahl setzt dessen
     ''' Bildschirm in den Dialog, der aus seinen Vorgaben ein System baut; ohne gewählten Typ ist
-    ''' das das Einlegesystem einlagig (LANDANEX.erzeugeIGestellsystem für den Typ Nothing).
+    ''' das das Einlegesystem einlagig (LANDANEX.erzeugeIGestellsystem für den Typ Nothing); der
+    ''' Bildschirm zeigt es als gewählten Typ, und ein anderer gewählter Typ baut ein anderes System.
     ''' </summary>
     <Fact>
     Public Sub Dialog_waehlt_den_Hersteller_und_baut_sein_System()
@@ -184,6 +185,16 @@ Public Class GestellsystemHerstellerTest
                 Assert.Single(dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)())
                 Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(dialog.Gestellsystem)
                 Assert.IsType(Of LANDANEX.Gestellsystem.EinlegesystemEinlagig)(dialog.Gestellsystem.IGestellsystem)
+
+                ' der Bildschirm des Herstellers zeigt die Typen für das Schrägdach, gewählt der des Systems;
+                ' ein anderer gewählter Typ gibt ein anderes System (wie Klone es beim OK des Dialogs baut)
+                Dim bildschirm = dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single()
+                Assert.Equal({GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG, GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG, GestellsystemManager.LANDANEX_EINLEGE_EINLAGIG, GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG},
+                             bildschirm.cmbGestellsystemtyp.Items.Cast(Of Gestellsystemtyp)().ToArray())
+                Assert.Same(GestellsystemManager.LANDANEX_EINLEGE_EINLAGIG, bildschirm.cmbGestellsystemtyp.SelectedItem)
+                bildschirm.cmbGestellsystemtyp.SelectedItem = GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG
+                Dim gewaehlt = CType(bildschirm, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True)
+                Assert.IsType(Of LANDANEX.Gestellsystem.KlemmsystemEinlagig)(gewaehlt.IGestellsystem)
             End Using
         Finally
             ModPVscout.g_projekt = vorherProjekt
