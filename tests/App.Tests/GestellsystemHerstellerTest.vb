@@ -202,4 +202,20 @@ Public Class GestellsystemHerstellerTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Wird ein Dach zum Flachdach, legt die Dachzeichnung das Vorgabe-Gestellsystem für
+    ''' Flachdächer an (GestellsystemManager.getDefaultGestellsystem): LANDANEX mit der
+    ''' Ost-West-Aufständerung, 30° Anstellwinkel.
+    ''' </summary>
+    <Fact>
+    Public Sub Flachdach_bekommt_die_Ost_West_Aufstaenderung()
+        Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+
+        dach.Dachart = Galnelio.Typ.Dachart.FLACHDACH
+
+        Dim basis = Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(dach.BaseGestellsystem)
+        Assert.Equal(30, basis.Anstellwinkel_grad)
+        Assert.IsType(Of LANDANEX.Gestellsystem.FlexOstWestAufstaenderung)(dach.Gestellsystem)
+    End Sub
+
 End Class

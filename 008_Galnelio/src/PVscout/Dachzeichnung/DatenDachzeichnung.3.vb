@@ -13,16 +13,21 @@ Namespace PVscout.Dachzeichnung
 
         Public Overrides Property Dachart As Galnelio.Typ.Dachart
             Set(value As Galnelio.Typ.Dachart)
+                Dim neuesGestellsystem As Boolean = False
                 If Not Me.Dachart = value Then
                     ' The comparison needs the previous roof type, so it runs before
                     ' MyBase.Dachart is assigned. A default mounting system is picked only when
                     ' none is set or the roof switches between flat and pitched. A change within
                     ' the same class keeps the current system.
                     If Me.Gestellsystem Is Nothing OrElse (Me.istFlachDach(value) AndAlso Me.istSchraegdach(Me.Dachart)) OrElse (Me.istSchraegdach(value) AndAlso Me.istFlachDach(Me.Dachart)) Then
-                        Me.Gestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(Me)
+                        neuesGestellsystem = True
                     End If
                 End If
                 MyBase.Dachart = value
+                ' The default system is built for the new roof type.
+                If neuesGestellsystem Then
+                    Me.BaseGestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(Me)
+                End If
             End Set
             Get
                 Return DirectCast(MyBase.Dachart, Galnelio.Typ.Dachart)
