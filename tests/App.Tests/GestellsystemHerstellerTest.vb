@@ -124,6 +124,19 @@ Public Class GestellsystemHerstellerTest
         Next
         Dim angeboten = GestellsystemManager.getAlleGestellsystemHersteller(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
         Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(Assert.Single(angeboten))
+
+        ' die Bildschirme mit eigenem Designer entstehen mit ihren Bildern aus den Ressourcen
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            For Each basis As PVscout.Dachzeichnung.BaseGestellsystem In {New PVscout.BaseGestellsystem.Renvotro(), New PVscout.BaseGestellsystem.Zenlalio()}
+                Using bildschirm = CType(Activator.CreateInstance(basis.TypeGestellsystemGUI), Control)
+                    Assert.NotEmpty(bildschirm.Controls)
+                End Using
+            Next
+        Finally
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
     End Sub
 
     ''' <summary>
