@@ -884,7 +884,7 @@ Partial Class PVModul
     End Sub
 
     Public Sub updateImageStrangverschaltung()
-        Me.updateImage()
+        Me.drawStrangverschaltung()
     End Sub
 
 
