@@ -5,14 +5,6 @@ Namespace Galnelio.Controls
     ''' </summary>
     Partial Class ComboBoxLanguage
 
-        ''' <summary>
-        ''' Gibt die Auswahländerung der Liste als SelectedIndexChanged dieser Klasse weiter
-        ''' (ComboBox_SelectedIndexChanged hing an nichts, so erreichte keine Auswahl die Masken).
-        ''' </summary>
-        Public Sub New()
-            AddHandler MyBase.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
-        End Sub
-
         ''' <summary>Leert die Liste.</summary>
         Public Sub Clear()
             Me.Items.Clear()
