@@ -186,9 +186,9 @@ Partial Class UserGestellsystemMiveTro
         '
         Me.NumericUpDownLanguageAzimuth.Location = New System.Drawing.Point(330, 5)
         Me.NumericUpDownLanguageAzimuth.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
-        Me.NumericUpDownLanguageAzimuth.MaxValue = New Decimal(New Integer() {45, 0, 0, 0})
+        Me.NumericUpDownLanguageAzimuth.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
         Me.NumericUpDownLanguageAzimuth.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
-        Me.NumericUpDownLanguageAzimuth.MinValue = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.NumericUpDownLanguageAzimuth.MinimumReal = New Decimal(New Integer() {5, 0, 0, 0})
         Me.NumericUpDownLanguageAzimuth.Name = "NumericUpDownLanguageAzimuth"
         Me.NumericUpDownLanguageAzimuth.Size = New System.Drawing.Size(120, 21)
         Me.NumericUpDownLanguageAzimuth.TabIndex = 12

@@ -29,9 +29,9 @@ Public Class StatikKlemme
             ' 2.5 per m² gives MESG_1, above 1.25 gives MESG_2, and otherwise the text stays
             ' empty. A zero Abstand or raster throws DivideByZeroException.
             If p_AnzahlHacken_BereichH_ProQuadratmeter > 2 / Abstand / p_rastermassung_m Then
-                mesg = Language.GetInstance.getText(MESG_1_BEFSTIGUNGSMITTELPROKREUZUNGZUGERING)
+                mesg = Galnelio.Sprache.Sprache.GetInstance.getText(MESG_1_BEFSTIGUNGSMITTELPROKREUZUNGZUGERING)
             ElseIf p_AnzahlHacken_BereichH_ProQuadratmeter > 1 / Abstand / p_rastermassung_m Then
-                mesg = Language.GetInstance.getText(MESG_2_BEFSTIGUNGSMITTELPROKREUZUNGZUGERING)
+                mesg = Galnelio.Sprache.Sprache.GetInstance.getText(MESG_2_BEFSTIGUNGSMITTELPROKREUZUNGZUGERING)
             End If
             Return mesg
         End Function
