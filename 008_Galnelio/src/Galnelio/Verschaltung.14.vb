@@ -62,8 +62,8 @@ Partial Public Class Verschaltung
                AndAlso anzStraengeProAnschluss * Me.Modul.Isc <= Me.Wechselrichter.MaxEingangsstrom _
                AndAlso p_anzStraengeAufAlleModulverteiler / artikelModulverteiler.AnzahlEingaenge <= anzAnschluesse _
                AndAlso artikelModulverteiler IsNot Nothing _
-               AndAlso artikelModulverteiler.MaxStrom >= Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * anzStraengeProAnschluss _
-               AndAlso artikelModulverteiler.MaxSpannung >= Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString Then
+               AndAlso artikelModulverteiler.EingangstromMax >= Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * anzStraengeProAnschluss _
+               AndAlso artikelModulverteiler.EingangsspannungMax >= Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString Then
 
                 'Modulverteiler anschliessen
                 Me.Modulverteiler = New Stufe.Modulverteiler(artikelModulverteiler, anzAnschluesse)
@@ -176,8 +176,8 @@ Partial Public Class Verschaltung
                AndAlso 2 * anzStraengeProMV * Me.Modul.Isc <= Me.Wechselrichter.MaxEingangsstrom _
                AndAlso p_anzStraengeAufAlleModulverteiler / (modulverteilerYST.AnzahlEingaenge * 2) <= anzMV _
                AndAlso modulverteilerYST IsNot Nothing _
-               AndAlso modulverteilerYST.MaxStrom >= Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * 2 * anzStraengeProMV _
-               AndAlso modulverteilerYST.MaxSpannung >= Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString Then
+               AndAlso modulverteilerYST.EingangstromMax >= Me.Modul.getIsc(Grenzwerte.MaxTemperatur, 1000, False) * 2 * anzStraengeProMV _
+               AndAlso modulverteilerYST.EingangsspannungMax >= Me.Modul.getUoc(Grenzwerte.MinTemperatur, 1000, False) * p_anzPVModuleProString Then
 
                 'Modulverteiler anschliessen
                 Me.Modulverteiler = New Stufe.Modulverteiler(modulverteilerYST, anzMV)
