@@ -8,6 +8,32 @@ Namespace My.Resources
     ''' </summary>
     Partial Friend Module Resources
 
+        ' Geschrieben nach den Aufrufern (UserGestellsystemIXRATEC.Designer.vb): Bild und Grafik des Gestellsystems (Platzhalterbilder).
+        Friend ReadOnly Property GestellsystemBild() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("GestellsystemBild", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property GestellsystemGrafik() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("GestellsystemGrafik", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        ' Geschrieben nach den Aufrufern (FrmStandortTR.vb): Textschlüssel der Registerkarten Schnee- und Windlastzone (Türkei).
+        Friend ReadOnly Property REGISTER_SCHNEE_TR() As String
+            Get
+                Return ResourceManager.GetString("REGISTER_SCHNEE_TR", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property REGISTER_WIND_TR() As String
+            Get
+                Return ResourceManager.GetString("REGISTER_WIND_TR", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property GestellsystemArt_unbekannt() As String
             Get
                 Return ResourceManager.GetString("GestellsystemArt_unbekannt", resourceCulture)
