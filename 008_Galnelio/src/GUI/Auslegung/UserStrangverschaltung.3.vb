@@ -7,7 +7,7 @@ Partial Class UserStrangverschaltung
     ''' width and length come back unchanged.
     ''' </summary>
     Private Sub Roof1_eventModulGroesseAbhaenigVomGestellsystemBerechnen(ByVal p_sender As Object, ByVal p_PVModul As Galnelio.Interface.Zeichnung.IPVModul, ByRef r_PVModulBreite_mm As Decimal, ByRef r_PVModulLaenge_mm As Decimal, ByVal p_Hochkant As Boolean)
-        If TypeOf Roof1.Dachzeichnung.Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
+        If TypeOf Roof1.DatenZeichnung.Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
             ' When not upright, width and length are swapped, and the caller sees the swapped
             ' values. The swap runs first, so the shortening below applies to the post-swap
             ' length.
@@ -16,7 +16,7 @@ Partial Class UserStrangverschaltung
                 r_PVModulBreite_mm = r_PVModulLaenge_mm
                 r_PVModulLaenge_mm = b
             End If
-            If Roof1.Dachzeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
+            If Roof1.DatenZeichnung.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH Then
                 ' The angle is in radians. cos(0.4363…) ≈ 0.906, so a 1700 mm length becomes about
                 ' 1540.7 mm. Width stays unchanged.
                 r_PVModulLaenge_mm = CDec(CDbl(r_PVModulLaenge_mm) * Math.Cos(0.4363323129985824))
