@@ -492,9 +492,10 @@ Partial Public Class UserMainFrame
         If m_speicherOptimiert = True Then
             Me.Elements.Clear()
         End If
-        ' Pages registered without a key are kept under their type name (Hashtable.Add threw on
-        ' the second empty key and ended initUserControls before the later pages were created).
-        Me.Elements.Add(If(key = String.Empty, item.GetType().FullName, key), item)
+        ' The first page registered without a key keeps the empty key (the step "Standort" names
+        ' it so); later ones are kept under their type name (Hashtable.Add threw on the second
+        ' empty key and ended initUserControls before the later pages were created).
+        Me.Elements.Add(If(key = String.Empty AndAlso Me.Elements.ContainsKey(key), item.GetType().FullName, key), item)
     End Sub
 
     ''' <summary>
@@ -504,13 +505,18 @@ Partial Public Class UserMainFrame
     Public Sub setAktive(ByVal p_name As String, Optional ByVal p_key As String = "")
         Dim aktiv As UserControl = Nothing
         If Me.Elements Is Nothing Then Exit Sub
-        For Each eintrag As DictionaryEntry In Me.Elements
-            Dim ctrl As UserControl = TryCast(eintrag.Value, UserControl)
-            If ctrl IsNot Nothing AndAlso (CStr(eintrag.Key) = p_name OrElse ctrl.Name = p_name OrElse ctrl.GetType().Name = p_name OrElse ctrl.GetType().FullName = p_name OrElse ctrl.GetType().Name = "User" & p_name) Then
-                aktiv = ctrl
-                Exit For
-            End If
-        Next
+        ' The page registered under the step's key comes first: several pages carry the empty
+        ' name, and the table's order is no order.
+        If p_name IsNot Nothing Then aktiv = TryCast(Me.Elements(p_name), UserControl)
+        If aktiv Is Nothing Then
+            For Each eintrag As DictionaryEntry In Me.Elements
+                Dim ctrl As UserControl = TryCast(eintrag.Value, UserControl)
+                If ctrl IsNot Nothing AndAlso (CStr(eintrag.Key) = p_name OrElse ctrl.Name = p_name OrElse ctrl.GetType().Name = p_name OrElse ctrl.GetType().FullName = p_name OrElse ctrl.GetType().Name = "User" & p_name) Then
+                    aktiv = ctrl
+                    Exit For
+                End If
+            Next
+        End If
         If aktiv Is Nothing Then Exit Sub
         ' The main window answers SelectedIDChanged by showing the step again (gotoPage,
         ' G_dlgMain_NeueAuswahl); a step already shown raises nothing more, or that never ends.
