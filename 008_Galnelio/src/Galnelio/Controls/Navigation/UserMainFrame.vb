@@ -75,7 +75,7 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(userVorschlagWRAuslegungAlternative1, "")
             Me.Controls.Add(userVorschlagWRAuslegungAlternative1)
             userVorschlagWRAuslegungAlternative1.AutoScrollMargin = New Size(0, 50)
-            Me.add("", userVorschlagWRAuslegungAlternative1)
+            Me.add("AuslegungAlternativen", userVorschlagWRAuslegungAlternative1)
 
             userVerkabelung1 = New GUI.Auslegung.UserVerkabelung
             setzeStandardWerte(userVerkabelung1, "userVerkabelung1")
