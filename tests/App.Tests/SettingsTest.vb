@@ -6,11 +6,13 @@ Public Class SettingsTest
 
     ''' <summary>
     ''' Die Einstellungen (Settings.xml) gehen beim Speichern vollständig hinaus und kommen beim
-    ''' nächsten Start wieder: ein Text (die Proxy-Adresse) und die Werte nach ihm.
+    ''' nächsten Start wieder: der Sonnenstandsalgorithmus (als sein Typ), Texte (die Proxy-Adresse)
+    ''' und die Werte nach ihnen.
     ''' </summary>
     <Fact>
     Public Sub Einstellungen_kommen_nach_dem_Speichern_wieder()
         Dim einstellungen As New Galnelio.Settings()
+        einstellungen.VerschattungSonnenstandsalgorithmus = New Galnelio.Verschattung.Sonnenstandsalgorithmus.SUNAE()
         einstellungen.ProxyServerAdresse = "proxy.local"
         einstellungen.ProxyServerBenutzer = "planer"
 
@@ -29,6 +31,7 @@ Public Class SettingsTest
 
         Assert.Equal("proxy.local", gelesen.ProxyServerAdresse)
         Assert.Equal("planer", gelesen.ProxyServerBenutzer)
+        Assert.IsType(Of Galnelio.Verschattung.Sonnenstandsalgorithmus.SUNAE)(gelesen.VerschattungSonnenstandsalgorithmus)
     End Sub
 
 End Class

@@ -5,7 +5,7 @@ Public Class StartTest
     ''' <summary>
     ''' Der Start (Sub Main) liest die Einstellungen, zeigt den Startbildschirm mit seinen
     ''' Startschritten und der Lizenzprüfung und zeigt dann das Hauptfenster; das Programm läuft,
-    ''' bis das Hauptfenster geschlossen wird.
+    ''' bis das Hauptfenster geschlossen wird; wie auf einem frischen Rechner, ohne Anwenderdaten.
     ''' </summary>
     <Fact>
     Public Sub Start_zeigt_das_Hauptfenster_und_endet_mit_ihm()
@@ -17,10 +17,14 @@ Public Class StartTest
                                              End If
                                          End Sub
         AddHandler System.Windows.Forms.Application.Idle, schliessen
-
-        ModPVscout.Main(New String() {})
-
-        RemoveHandler System.Windows.Forms.Application.Idle, schliessen
+        Dim anwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.Combine(System.IO.Path.GetTempPath(), "StartTest" & Guid.NewGuid().ToString("N")))
+        Try
+            ModPVscout.Main(New String() {})
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", anwenderdaten)
+            RemoveHandler System.Windows.Forms.Application.Idle, schliessen
+        End Try
         Assert.True(gezeigt)
         Assert.True(ModPVscout.g_dlgMain.IsDisposed)
     End Sub

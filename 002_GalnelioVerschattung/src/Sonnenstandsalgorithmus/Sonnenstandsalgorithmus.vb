@@ -3,7 +3,22 @@ Namespace Sonnenstandsalgorithmus
     ''' Basis aller Sonnenstandsalgorithmen: Azimut und Sonnenhöhe in Grad für Zeitpunkt und Ort
     ''' </summary>
     Public MustInherit Class Sonnenstandsalgorithmus
+        Implements System.Xml.Serialization.IXmlSerializable
+
         Public MustOverride Function Copy() As Sonnenstandsalgorithmus
+
+        ' The settings (Galnelio.Settings, VerschattungSonnenstandsalgorithmus) keep the algorithm as
+        ' the type named in its element, which holds nothing more.
+        Public Function GetSchema() As System.Xml.Schema.XmlSchema Implements System.Xml.Serialization.IXmlSerializable.GetSchema
+            Return Nothing
+        End Function
+
+        Public Sub ReadXml(ByVal p_XmlReader As System.Xml.XmlReader) Implements System.Xml.Serialization.IXmlSerializable.ReadXml
+            p_XmlReader.Skip()
+        End Sub
+
+        Public Sub WriteXml(ByVal p_XmlWriter As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
+        End Sub
 
         Public MustOverride Sub SunPosition(ByRef r_SunAzimuth As Double, ByRef r_SunHeight As Double, ByVal p_td As Date, ByVal p_lat As Double, ByVal p_lon As Double, ByVal p_timezone As Double)
 
