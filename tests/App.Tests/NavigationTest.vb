@@ -39,4 +39,29 @@ Public Class NavigationTest
         Assert.Equal(dach.ctrlTextKey, modulAuswahl.parentNameSecondLevelCtrl)
     End Sub
 
+    ''' <summary>
+    ''' Jeder Navigationsschritt (buildNavigation) im Hauptfenster, wie der Start es baut, mit einem
+    ''' neuen Projekt: ShowUserCtrl zeigt die Seite des Schritts ohne Fehler.
+    ''' </summary>
+    <Fact>
+    Public Sub Jeder_Schritt_zeigt_seine_Seite()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                Dim liste As Hashtable = DirectCast(GetType(ModPVscout).GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
+                Dim fehler As New List(Of String)
+                For Each e In liste.Values.Cast(Of FirmenEinstellungen.NavigationsItem)().OrderBy(Function(x) x.ctrlName)
+                    Try
+                        hauptfenster.ShowUserCtrl(e.ctrlName, False)
+                    Catch ex As Exception
+                        fehler.Add(e.ctrlName & ": " & ex.ToString())
+                    End Try
+                Next
+                Assert.True(fehler.Count = 0, String.Join(vbLf, fehler))
+            End Using
+        End Using
+    End Sub
+
 End Class
