@@ -4,7 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 BIN=$PWD/../src/bin/Debug/net48
 T=$(mktemp -d)
-mcs -nologo -out:$T/erzeuge.exe -r:$BIN/Galnelio.Basis.dll -r:$BIN/App.dll -r:System.Xml.dll erzeuge.cs
-cp $BIN/*.dll $T/
+mcs -nologo -out:$T/erzeuge.exe -r:$BIN/Galnelio.Basis.dll -r:$BIN/App.exe -r:System.Xml.dll erzeuge.cs
+cp $BIN/*.dll $BIN/App.exe $T/
 (cd "$T" && LC_ALL=C mono erzeuge.exe "$OLDPWD/../data/Datenbank/")
 rm -rf "$T"
