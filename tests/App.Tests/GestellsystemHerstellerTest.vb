@@ -111,8 +111,7 @@ Public Class GestellsystemHerstellerTest
     ''' Der Auswahlrahmen (FrmGestellsystem.comboGestellsystemHersteller_SelectedIndexChanged)
     ''' erzeugt den Bildschirm des gewählten Herstellers aus TypeGestellsystemGUI mit
     ''' Activator.CreateInstance: jeder der vier nennt einen Typ mit öffentlichem Konstruktor ohne
-    ''' Argumente, der IUserGestellsystemTyp ist. Für ein Ziegel-Satteldach bietet der Rahmen
-    ''' LANDANEX an (getMoeglicheTypen führt nur dessen Systeme).
+    ''' Argumente, der IUserGestellsystemTyp ist.
     ''' </summary>
     <Fact>
     Public Sub Auswahlrahmen_findet_den_Bildschirm_jedes_Herstellers()
@@ -122,8 +121,6 @@ Public Class GestellsystemHerstellerTest
             Assert.True(GetType(Galnelio.IUserGestellsystemTyp).IsAssignableFrom(typ), typ.FullName)
             Assert.NotNull(typ.GetConstructor(Type.EmptyTypes))
         Next
-        Dim angeboten = GestellsystemManager.getAlleGestellsystemHersteller(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
-        Assert.IsType(Of PVscout.BaseGestellsystem.LANDANEX)(Assert.Single(angeboten))
 
         ' die Bildschirme mit eigenem Designer entstehen mit ihren Bildern aus den Ressourcen
         Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
@@ -170,7 +167,7 @@ Public Class GestellsystemHerstellerTest
 
     ''' <summary>
     ''' Der Dialog des Gestellsystems für das aktuelle Dach (ein neues Ziegel-Satteldach): setAktiv
-    ''' baut die Liste der Hersteller, wählt den ersten (LANDANEX), und die Auswahl setzt dessen
+    ''' baut die Liste der Hersteller, wählt den des Dachs (LANDANEX, die Vorgabe), und die Auswahl setzt dessen
     ''' Bildschirm in den Dialog, der aus seinen Vorgaben ein System baut; ohne gewählten Typ ist
     ''' das das Einlegesystem einlagig (LANDANEX.erzeugeIGestellsystem für den Typ Nothing); der
     ''' Bildschirm zeigt es als gewählten Typ, und ein anderer gewählter Typ baut ein anderes System.
@@ -192,6 +189,8 @@ Public Class GestellsystemHerstellerTest
                 dialog.Dachart = dach.Dachart
                 dialog.PVModul = dach.PVModul
                 dialog.Projekt = ModPVscout.g_projekt
+                ' wie ModPVscout.GestellsystemUndEinstellungenAufGUISchreiben: das System des Dachs (die Vorgabe LANDANEX)
+                dialog.Gestellsystem = New PVscout.BaseGestellsystem.LANDANEX()
 
                 dialog.setAktiv()
 

@@ -6,6 +6,9 @@ Partial Public Class FrmGestellsystem
             Return ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1
         End Get
     End Property
+    ' Written from its caller UserGestellsystemCalnovia.vb(327-335): the roof pitch the Calnovia screen writes onto the
+    ' form it stands in (read late-bound, so Public); not shown on the form.
+    Public klb_DachNeigung As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class
 
 Namespace GUI.PVGenerator

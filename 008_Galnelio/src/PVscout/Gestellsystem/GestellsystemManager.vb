@@ -301,10 +301,11 @@ Namespace PVscout.Gestellsystem
         End Function
 
         ''' <summary>
-        ''' Builds a fresh list on every call, so callers may change the result. It holds only the
-        ''' six LANDANEX types. Garleren is added, last, only when ModDatenbankGarleRen reports Garleren
-        ''' modules present. Every catalogue entry missing here is never offered by
-        ''' getMoeglicheTypen, getMoeglicheHersteller or getAlleGestellsystemHersteller.
+        ''' Builds a fresh list on every call, so callers may change the result. It holds the six
+        ''' LANDANEX types first, then every catalogue entry of a maker that getGestellklasseVonHersteller
+        ''' builds and whose screen the frame can create (not Fenrimex, which has no class there, nor
+        ''' Minovio, whose TypeGestellsystemGUI throws). Garleren is added, last, only when
+        ''' ModDatenbankGarleRen reports Garleren modules present.
         ''' </summary>
         Private Shared Function getMoeglicheTypen() As List(Of Gestellsystemtyp)
             getMoeglicheTypen = New List(Of Gestellsystemtyp)
@@ -314,6 +315,15 @@ Namespace PVscout.Gestellsystem
             getMoeglicheTypen.Add(LANDANEX_EINLEGE_ZWEILAGIG)
             getMoeglicheTypen.Add(LANDANEX_SUED)
             getMoeglicheTypen.Add(LANDANEX_OSTWEST)
+            getMoeglicheTypen.AddRange({GALNELIO_EINLAGIG, GALNELIO_AUFSTAENDERUNG, CALNOVIA_EINLAGIG, CALNOVIA_ZWEILAGIG, CALNOVIA_AUFSTAENDERUNG, CALNOVIA_ALUGRID, CALNOVIA_ALUGRID_PLUS,
+                CALNOVIA_ALUGRID_100, CALNOVIA_ALUGRID_100_PLUS, CALNOVIA_SINGLEFIX, CALNOVIA_FIXZ, RALLATIX_EINLAGIG, RALLATIX_ZWEILAGIG, RALLATIX_EINLEGE, VELTEREX_VARIOSOLE,
+                VELTEREX_METASOLE, VELTEREX_CONSOLE, LANNELIA_EINLAGIG, LANNELIA_ZWEILAGIG, LANVOTRA_EINLAGIG, LANVOTRA_ZWEILAGIG, LANVOTRA_PLAN, MiveTro_EINLAGIG, MiveTro_ZWEILAGIG,
+                MiveTro_AUFSTAENDERUNG, MiveTro_AUFSTAENDERUNG_OSTWEST, IXRATEC_RELAY_EINLAGIG, IXRATEC_REDUCE_EINLAGIG_TRAPEZ, IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ,
+                IXRATEC_REJECTBA_AUFSTAENDERUNG, IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST, WELVINEX_SEWAFIX, WELVINEX_WASEFIX, SELRARIO_MIRALUX3_AUFSTAENDERUNG_OSTWEST,
+                OBROTOR_MACH1_AUFSTAENDERUNG, OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST, OBROTOR_TRAPEZ_HF, OBROTOR_TRAPEZ_QF, RENVOTRO_EINLAGIG, RENVOTRO_ZWEILAGIG,
+                RENVOTRO_EINLAGIG_CHRONOS, RENVOTRO_ZWEILAGIG_CHRONOS, RENVOTRO_SUED, RENVOTRO_OSTWEST, RENVOTRO_EINLAGIG_TRAPEZ, RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS,
+                ZENLALIO_EINLAGIG, ZENLALIO_ZWEILAGIG, ZENLALIO_TRFIX_EINLAGIG_TRAPEZ, ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG, ZENLALIO_TRICFBOX_SUED, ZENLALIO_TRICFBOX_OSTWEST,
+                ZENLALIO_TRICDUO_SUED10, ZENLALIO_TRICDUO_SUED18, ZENLALIO_TRICDUO_OSTWEST, ELMENIA_EINLAGIG, ELMENIA_ZWEILAGIG, ELMENIA_EINLAGIG_TRAPEZ, ELMENIA_AUFSTAENDERUNG_SUED})
 
             If ModDatenbankGarleRen.GarlerenModuleVerhanden() Then
                 getMoeglicheTypen.Add(WELVOTIA_GARLEREN)
