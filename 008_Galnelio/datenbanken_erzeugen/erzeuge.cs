@@ -38,7 +38,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Wechselrichter>>.startSerialize(z, wr, XT.Standard, false);
     }
 
-    // Udc max 1000 V, MPP 160-800 V, je Tracker eine Klemme mit 13 A (Kurzschluss 17 A), DC-Leistung 110 % der AC-Leistung.
+    // Udc max 1000 V, MPP 160-800 V, je Tracker eine Klemme mit 16 A (Kurzschluss 20 A; ein Strang aus 400-W-Modulen mit Impp 12,9 A braucht bei 70 °C mehr als 13 A), DC-Leistung 110 % der AC-Leistung.
     static PVscout.Artikel.Wechselrichter Wechselrichter(string nummer, string bezeichnung, decimal pac, int tracker, int phasen)
     {
         var w = new PVscout.Artikel.Wechselrichter();
@@ -60,7 +60,7 @@ class Erzeuge
         w.EtaEuro_Absolute = 0.965m;
         w.EtaEuro_pro = 96.5m;
         for (int i = 0; i < tracker; i++)
-            w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 13m, pac * 1.1m / tracker, 17m, 160m, 800m, 160m, 800m, null));
+            w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 16m, pac * 1.1m / tracker, 20m, 160m, 800m, 160m, 800m, null));
         return w;
     }
 }

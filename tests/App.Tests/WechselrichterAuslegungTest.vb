@@ -40,10 +40,13 @@ Public Class WechselrichterAuslegungTest
         modul.TK_Uoc_VproK = -0.12D
         modul.TK_Isc_AproK = 0.004D
         modul.UmaxSystem_V = 1000D
+        Return sucheKombinationen(New List(Of IWechselrichter) From {p_Wechselrichter}, modul)
+    End Function
 
+    Private Shared Function sucheKombinationen(ByVal p_Wechselrichter As List(Of IWechselrichter), ByVal modul As PVModul) As Kombination.DataList
         Dim parameter As New UebergabeParameter_getKombinationen()
         parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul}}
-        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {p_Wechselrichter}
+        parameter.m_Wechselrichter = p_Wechselrichter
         parameter.m_MinLeistungsverhaeltnis_prozent = 80
         parameter.m_MaxLeistungsverhaeltnis_prozent = 120
         parameter.m_minTemperatur_gradFuerLeerlauf = -10
@@ -125,6 +128,61 @@ Public Class WechselrichterAuslegungTest
         Dim verschaltung As Verschaltung = Assert.Single(kombi.getVerschaltungen(False))
         Assert.Equal(2, verschaltung.getStringsAmMPPT(0))
         Assert.Equal(10, verschaltung.getModuleProStringAmMPPT(0))
+    End Sub
+
+    ''' <summary>
+    ''' Die mitgelieferte Datenbank (008_Galnelio/data/Datenbank/Datenbank_Wechselrichter.dat), wie
+    ''' getWechselrichterDatabase sie aus dem Datenbankordner der Anwenderdaten liest, gibt für 20
+    ''' Module zu 400 W (Uoc 37 V, Umpp 31 V, -0,0999 V/K; Impp 12,9 A, +0,00685 A/K) eine Kombination.
+    ''' Von Hand: Uoc(-10) = 37 + 35 * 0,0999 = 40,50 V, höchstens 24 Module je Strang (971,9 V &lt;=
+    ''' 1000 V); Umpp(70) = 31 - 45 * 0,0999 = 26,50 V, mindestens 7 (185,5 V &gt;= 160 V, 6 geben 159,0 V);
+    ''' Impp(70) = 12,9 + 45 * 0,00685 = 13,21 A &lt;= 16 A: ein Strang je Tracker. Leistungsband 80 bis
+    ''' 120 %: allein passt nur der 8-kW-Wechselrichter (8000 W, 100 %; 5 kW gäben 160 %), mit 13 + 7
+    ''' (der längste Strang, der dem zweiten Tracker seine 7 lässt); zu zweit 5 kW 12 (96 %) + 3 kW 8
+    ''' (107 %), 3 kW 7 (93 %) + 5 kW 13 (104 %), 5 kW 10 + 5 kW 10 (je 80 %), 5 kW 11 (88 %) + 3 kW 9
+    ''' (120 %): fünf Kombinationen, jede mit allen 8000 W.
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_mit_der_mitgelieferten_Datenbank()
+        Dim ordner As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "WechselrichterAuslegungTest_" & Guid.NewGuid().ToString("N"))
+        Dim vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
+            Dim datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+            System.IO.Directory.CreateDirectory(datenbank)
+            Dim quelle As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until System.IO.File.Exists(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Wechselrichter.dat"))
+                quelle = quelle.Parent
+            Loop
+            System.IO.File.Copy(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Wechselrichter.dat"), datenbank & "Datenbank_Wechselrichter.dat")
+            ModPVscout.reloadWRDatenbank()
+            Dim liste As List(Of Global.PVscout.Artikel.Wechselrichter) = ModPVscout.getWechselrichterDatabase()
+            Assert.Equal(3, liste.Count)
+
+            Dim modul As New PVModul()
+            modul.Pmpp_W = 400D
+            modul.Uoc_V = 37D
+            modul.Umpp_V = 31D
+            modul.Isc_A = 13.7D
+            modul.Impp_A = 12.9D
+            modul.TK_Uoc_VproK = -0.0999D
+            modul.TK_Isc_AproK = 0.00685D
+            modul.UmaxSystem_V = 1000D
+
+            Dim kombinationen As List(Of Kombination.Data) = sucheKombinationen(liste.ConvertAll(Of IWechselrichter)(Function(wr) wr), modul).getKombinationen()
+            Assert.Equal(5, kombinationen.Count)
+            For Each kombi As Kombination.Data In kombinationen
+                Assert.Equal(8000D, kombi.getVerschaltungen(False).Sum(Function(v) v.getGesamtPVLeistung_W()))
+            Next
+            Dim allein As Verschaltung = Assert.Single(Assert.Single(kombinationen, Function(k) k.getVerschaltungen(False).Count = 1).getVerschaltungen(False))
+            Assert.Equal("WR-8000-2", allein.Wechselrichter.Artikelnummer)
+            Assert.Equal(13, allein.getAnzahlModuleAnMPPT(0))
+            Assert.Equal(7, allein.getAnzahlModuleAnMPPT(1))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorher)
+            ModPVscout.reloadWRDatenbank()
+            If System.IO.Directory.Exists(ordner) Then System.IO.Directory.Delete(ordner, True)
+        End Try
     End Sub
 
 End Class
