@@ -29,6 +29,8 @@ class Erzeuge
             Modul("GM-370M", "Monomodul 370 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 370m, 41.0m, 11.40m, 34.2m, 10.82m, 1755m, 1038m, 35m, 20.0m, 66),
             Modul("GM-300P", "Polymodul 300 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 300m, 39.8m, 9.60m, 32.4m, 9.26m, 1650m, 992m, 35m, 18.5m, 60) };
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PVModul>>.startSerialize(z, module, XT.XML, false);
+
+        ErzeugeWechselrichter(z);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.
@@ -57,5 +59,43 @@ class Erzeuge
         m.NOCT = 45m;
         m.Wirkungsgrad = System.Math.Round(p * 100000m / (laenge * breite), 2); // % = P / (Fläche m² * 1000 W/m²) * 100
         return m;
+    }
+
+    // x17 (Issue 17): drei allgemeine Wechselrichter für die Auslegung, wie getWechselrichterDatabase (ModPVscout.28) sie liest.
+    static void ErzeugeWechselrichter(string z)
+    {
+        var wr = new List<PVscout.Artikel.Wechselrichter>
+        {
+            Wechselrichter("WR-3000-1", "Wechselrichter 3 kW, 1 MPP-Tracker", 3000m, 1, 1),
+            Wechselrichter("WR-5000-2", "Wechselrichter 5 kW, 2 MPP-Tracker", 5000m, 2, 3),
+            Wechselrichter("WR-8000-2", "Wechselrichter 8 kW, 2 MPP-Tracker", 8000m, 2, 3),
+        };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Wechselrichter>>.startSerialize(z, wr, XT.Standard, false);
+    }
+
+    // Udc max 1000 V, MPP 160-800 V, je Tracker eine Klemme mit 16 A (Kurzschluss 20 A; ein Strang aus 400-W-Modulen mit Impp 12,9 A braucht bei 70 °C mehr als 13 A), DC-Leistung 110 % der AC-Leistung.
+    static PVscout.Artikel.Wechselrichter Wechselrichter(string nummer, string bezeichnung, decimal pac, int tracker, int phasen)
+    {
+        var w = new PVscout.Artikel.Wechselrichter();
+        w.Artikelnummer = nummer;
+        w.Bezeichnung = bezeichnung;
+        w.Hersteller = "Allgemein";
+        w.HerstellerID = "ALG";
+        w.Aktiv = true;
+        w.ArtikelIstVerfuegbar = true;
+        w.UdcMax_V = 1000m;
+        w.UdcMin_V = 120m;
+        w.UmppMin_V = 160m;
+        w.UmppMax_V = 800m;
+        w.PacNenn_VA = pac;
+        w.PacMax_VA = pac;
+        w.PdcNenn_W = pac * 1.1m;
+        w.AnzahlEinspeisephasen = phasen;
+        w.EtaMax_Absolute = 0.975m;
+        w.EtaEuro_Absolute = 0.965m;
+        w.EtaEuro_pro = 96.5m;
+        for (int i = 0; i < tracker; i++)
+            w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 16m, pac * 1.1m / tracker, 20m, 160m, 800m, 160m, 800m, null));
+        return w;
     }
 }
