@@ -18,6 +18,7 @@ Namespace Galnelio.Berechnung.Elektrik.Lastprofil
         End Class
 
         ''' <summary>Die Werte des Lastgangs als Punkte, in ihrer Reihenfolge (leer ohne Werte).</summary>
+        <System.Xml.Serialization.XmlIgnore()>
         Public ReadOnly Property Daten As Datenpunkt()
             Get
                 Dim l_punkte As New List(Of Datenpunkt)
@@ -34,6 +35,7 @@ Namespace Galnelio.Berechnung.Elektrik.Lastprofil
         ''' Ein Punkt je Tag des Lastgangs, in der Reihenfolge der Tage: der Tag und die Summe der
         ''' Leistungswerte dieses Tages.
         ''' </summary>
+        <System.Xml.Serialization.XmlIgnore()>
         Public ReadOnly Property Tageswerte As Datenpunkt()
             Get
                 Dim l_tage As New List(Of Datenpunkt)
