@@ -31,6 +31,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PVModul>>.startSerialize(z, module, XT.XML, false);
 
         ErzeugeWechselrichter(z);
+        erzeugeLastgaenge(z);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.
@@ -97,5 +98,27 @@ class Erzeuge
         for (int i = 0; i < tracker; i++)
             w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 16m, pac * 1.1m / tracker, 20m, 160m, 800m, 160m, 800m, null));
         return w;
+    }
+
+    // x11 (issue 11): die Lastgangvorlage, wie getLastgaengeDatabase sie liest: ein Datenjahr mit
+    // einem Haushaltsprofil, die mittlere Leistung (W) je Monat (im Jahr 4035 kWh), das GetLastprofil
+    // auf den Jahresverbrauch des Projekts skaliert.
+    static void erzeugeLastgaenge(string z)
+    {
+        double[] w = { 560, 530, 480, 430, 400, 380, 380, 390, 420, 470, 530, 580 };
+        var werte = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert[w.Length];
+        for (int i = 0; i < w.Length; i++)
+            werte[i] = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert(new System.DateTime(2010, i + 1, 1), w[i]);
+        var lp = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data();
+        lp.Werte = werte;
+        lp.LastprofilBasics = new Galnelio.Berechnung.Elektrik.Lastprofil.LastprofilBasics();
+        lp.LastprofilBasics.Profil = new Galnelio.Berechnung.Elektrik.Lastprofil.ProfilDict();
+        lp.LastprofilBasics.Profil.key = Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Haushalt_ermittelt;
+        lp.LastprofilBasics.Profil.value = "Haushalt";
+        var jahr = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets();
+        jahr.Jahr = "2010";
+        jahr.ArrayLastprofil = new[] { lp };
+        var liste = new List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets> { jahr };
+        Galnelio.Helper.XML.Serialisation<List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets>>.startSerialize(z, liste, XT.Binaer, false);
     }
 }
