@@ -146,6 +146,7 @@ Partial Public Module ModPVscout
         If g_SplashScreenLicenseNotValid Then Return False
 
         g_projekt = New Projekt()
+        setDefaultStandort()
 
         ' The database is loaded after the project exists and before FrmMain is created and
         ' initialised.

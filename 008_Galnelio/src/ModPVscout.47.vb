@@ -108,7 +108,7 @@ Partial Public Module ModPVscout
         End If
 
         Dim defaultWert As String = Nothing
-        Dim dbArray As String() = Directory.GetDirectories(TemplatePath())
+        Dim dbArray As String() = If(Directory.Exists(pfad), Directory.GetDirectories(pfad), New String() {})
         Dim idx As Integer
 
         For idx = 0 To dbArray.Length - 1
@@ -120,9 +120,9 @@ Partial Public Module ModPVscout
             End If
         Next
 
-        ' Without a match the first subdirectory is used. The template path must therefore contain
-        ' at least one subdirectory, or this index throws.
-        If defaultWert Is Nothing Then defaultWert = dbArray(0)
+        ' Without a match the first subdirectory is used; without any (no location data) there is
+        ' no default location.
+        If defaultWert Is Nothing AndAlso dbArray.Length > 0 Then defaultWert = dbArray(0)
 
         If defaultWert Is Nothing Then Return Nothing
 

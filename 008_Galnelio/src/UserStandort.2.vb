@@ -8,17 +8,18 @@ Partial Class UserStandort
 
     Private Sub saveGK()
 
+        ' A project without location (no location data) has no terrain category set by hand.
         ' Outside lowland, only GK_manuell, island or coast set the flag. In lowland, GK_manuell
         ' or a coastal or city distance of exactly 0 sets it, and island and coast are not
         ' checked.
         If (Not ModPVscout.g_projekt.g_Tiefland AndAlso _
-            (ModPVscout.g_projekt.g_Standort.GK_manuell OrElse _
+            ((ModPVscout.g_projekt.g_Standort IsNot Nothing AndAlso ModPVscout.g_projekt.g_Standort.GK_manuell) OrElse _
              ModPVscout.g_projekt.g_Insel.istAktiv OrElse _
              ModPVscout.g_projekt.g_Kueste.istAktiv)) _
         OrElse (ModPVscout.g_projekt.g_Tiefland AndAlso _
             (ModPVscout.g_projekt.g_Kuestenabstand = 0 OrElse _
              ModPVscout.g_projekt.g_Stadtabstand = 0 OrElse _
-             ModPVscout.g_projekt.g_Standort.GK_manuell)) Then
+             (ModPVscout.g_projekt.g_Standort IsNot Nothing AndAlso ModPVscout.g_projekt.g_Standort.GK_manuell))) Then
             ModPVscout.g_projekt.g_gk = True
         Else
             ModPVscout.g_projekt.g_gk = False

@@ -20,8 +20,10 @@ Partial Class UserAuslegungAlternative
         Me.labCosPhi = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labCosPhi"}
         Me.pScrollerForItems = New Galnelio.Controls.Panel() With {.Name = "pScrollerForItems", .AutoScroll = True}
         Me.pDummyScrollingInner = New Galnelio.Controls.Panel() With {.Name = "pDummyScrollingInner"}
+        ' the storage pie button (setAktiv places it; shown only with storage, as on the storage result page)
+        Me.btnAkkuPie = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnAkkuPie", .Visible = False}
         Me.pScrollerForItems.Controls.Add(Me.pDummyScrollingInner)
-        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.pScrollerForItems}
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.pScrollerForItems, Me.btnAkkuPie}
             Me.grpAuslegungErgebnis.Controls.Add(feld)
         Next
         Me.Controls.Add(Me.grpAuslegungErgebnis)

@@ -40,6 +40,9 @@ Namespace GUI.PVGenerator
 
             RaiseEvent eventWaitingStatusChanged(True)
 
+            ' The drawing shows the project's chosen roof, as opening a project hands it on.
+            If ModPVscout.getDatenDachzeichnung() IsNot Nothing AndAlso ModPVscout.getDatenDachzeichnung() IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
+
             Try
                 RaiseEvent eventGeneratorDatenHolen(Me, Me, New schreibeWerte(AddressOf schreibeWerteAufGui))
             Catch ex As Exception
