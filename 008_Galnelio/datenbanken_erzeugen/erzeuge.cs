@@ -22,5 +22,103 @@ class Erzeuge
         }
         Galnelio.Helper.XML.Serialisation<List<Galnelio.DbPreise>>.startSerialize(z, preise, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Verfuegbarkeit>>.startSerialize(z, verfuegbar, XT.XML, false);
+
+        // x12: drei allgemeine PV-Module (kein Herstellerkatalog) für Modulauswahl und Dachzeichnung, Datenbank_PVModul.dat (getPVModul_PVscoutDatabase)
+        var module = new List<Galnelio.Artikel.PVModul> {
+            Modul("GM-400M", "Monomodul 400 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 400m, 37.0m, 13.70m, 31.0m, 12.90m, 1722m, 1134m, 30m, 21.5m, 54),
+            Modul("GM-370M", "Monomodul 370 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 370m, 41.0m, 11.40m, 34.2m, 10.82m, 1755m, 1038m, 35m, 20.0m, 66),
+            Modul("GM-300P", "Polymodul 300 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 300m, 39.8m, 9.60m, 32.4m, 9.26m, 1650m, 992m, 35m, 18.5m, 60) };
+        Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PVModul>>.startSerialize(z, module, XT.XML, false);
+
+        ErzeugeWechselrichter(z);
+        erzeugeLastgaenge(z);
+    }
+
+    // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.
+    static Galnelio.Artikel.PVModul Modul(string typ, string text, Galnelio.Typ.Zellen zellen, decimal p, decimal uoc, decimal isc, decimal umpp, decimal impp,
+                                          decimal laenge, decimal breite, decimal dicke, decimal gewicht, int zellenInReihe)
+    {
+        var m = new Galnelio.Artikel.PVModul();
+        m.Artikelnummer = "PV-" + typ;
+        m.Hersteller = "Allgemein";
+        m.Typ = typ;
+        m.Beschreibung1 = new Galnelio.Datentypen.ArtikelText(text, text);
+        m.Technologie = zellen;
+        m.Zellenmaterial = Galnelio.Typ.Zellenmaterial.SILIZIUM;
+        m.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN;
+        m.Anschluss = Galnelio.Typ.Anschluss.MC4;
+        m.Pmpp_W = p; m.Uoc_V = uoc; m.Isc_A = isc; m.Umpp_V = umpp; m.Impp_A = impp;
+        m.TK_Uoc_VproK = System.Math.Round(-0.0027m * uoc, 4);
+        m.TK_Isc_AproK = System.Math.Round(0.0005m * isc, 4);
+        m.TK_Umpp_VproK = System.Math.Round(-0.0037m * umpp, 4);
+        m.TK_Impp_AproK = System.Math.Round(0.0004m * impp, 4);
+        m.TemperaturkoeffizientLeistung = -0.34m;
+        m.UmaxSystem_V = 1000m;
+        m.Laenge_mm = laenge; m.Breite_mm = breite; m.Dicke_mm = dicke; m.Gewicht_Kg = gewicht;
+        m.Pmpp_NegTol = 0m; m.Pmpp_PosTol = 5m;
+        m.ZellenInReihe = zellenInReihe;
+        m.NOCT = 45m;
+        m.Wirkungsgrad = System.Math.Round(p * 100000m / (laenge * breite), 2); // % = P / (Fläche m² * 1000 W/m²) * 100
+        return m;
+    }
+
+    // x17 (Issue 17): drei allgemeine Wechselrichter für die Auslegung, wie getWechselrichterDatabase (ModPVscout.28) sie liest.
+    static void ErzeugeWechselrichter(string z)
+    {
+        var wr = new List<PVscout.Artikel.Wechselrichter>
+        {
+            Wechselrichter("WR-3000-1", "Wechselrichter 3 kW, 1 MPP-Tracker", 3000m, 1, 1),
+            Wechselrichter("WR-5000-2", "Wechselrichter 5 kW, 2 MPP-Tracker", 5000m, 2, 3),
+            Wechselrichter("WR-8000-2", "Wechselrichter 8 kW, 2 MPP-Tracker", 8000m, 2, 3),
+        };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Wechselrichter>>.startSerialize(z, wr, XT.Standard, false);
+    }
+
+    // Udc max 1000 V, MPP 160-800 V, je Tracker eine Klemme mit 16 A (Kurzschluss 20 A; ein Strang aus 400-W-Modulen mit Impp 12,9 A braucht bei 70 °C mehr als 13 A), DC-Leistung 110 % der AC-Leistung.
+    static PVscout.Artikel.Wechselrichter Wechselrichter(string nummer, string bezeichnung, decimal pac, int tracker, int phasen)
+    {
+        var w = new PVscout.Artikel.Wechselrichter();
+        w.Artikelnummer = nummer;
+        w.Bezeichnung = bezeichnung;
+        w.Hersteller = "Allgemein";
+        w.HerstellerID = "ALG";
+        w.Aktiv = true;
+        w.ArtikelIstVerfuegbar = true;
+        w.UdcMax_V = 1000m;
+        w.UdcMin_V = 120m;
+        w.UmppMin_V = 160m;
+        w.UmppMax_V = 800m;
+        w.PacNenn_VA = pac;
+        w.PacMax_VA = pac;
+        w.PdcNenn_W = pac * 1.1m;
+        w.AnzahlEinspeisephasen = phasen;
+        w.EtaMax_Absolute = 0.975m;
+        w.EtaEuro_Absolute = 0.965m;
+        w.EtaEuro_pro = 96.5m;
+        for (int i = 0; i < tracker; i++)
+            w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 16m, pac * 1.1m / tracker, 20m, 160m, 800m, 160m, 800m, null));
+        return w;
+    }
+
+    // x11 (issue 11): die Lastgangvorlage, wie getLastgaengeDatabase sie liest: ein Datenjahr mit
+    // einem Haushaltsprofil, die mittlere Leistung (W) je Monat (im Jahr 4035 kWh), das GetLastprofil
+    // auf den Jahresverbrauch des Projekts skaliert.
+    static void erzeugeLastgaenge(string z)
+    {
+        double[] w = { 560, 530, 480, 430, 400, 380, 380, 390, 420, 470, 530, 580 };
+        var werte = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert[w.Length];
+        for (int i = 0; i < w.Length; i++)
+            werte[i] = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert(new System.DateTime(2010, i + 1, 1), w[i]);
+        var lp = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data();
+        lp.Werte = werte;
+        lp.LastprofilBasics = new Galnelio.Berechnung.Elektrik.Lastprofil.LastprofilBasics();
+        lp.LastprofilBasics.Profil = new Galnelio.Berechnung.Elektrik.Lastprofil.ProfilDict();
+        lp.LastprofilBasics.Profil.key = Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Haushalt_ermittelt;
+        lp.LastprofilBasics.Profil.value = "Haushalt";
+        var jahr = new Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets();
+        jahr.Jahr = "2010";
+        jahr.ArrayLastprofil = new[] { lp };
+        var liste = new List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets> { jahr };
+        Galnelio.Helper.XML.Serialisation<List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets>>.startSerialize(z, liste, XT.Binaer, false);
     }
 }
