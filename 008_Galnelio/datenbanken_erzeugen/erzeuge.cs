@@ -32,6 +32,18 @@ class Erzeuge
 
         ErzeugeWechselrichter(z);
         erzeugeLastgaenge(z);
+        erzeugeCalnoviaUnterkonstruktion(z);
+    }
+
+    // x13 (issue 13): die zwei Windbleche der AluGrid-Aufständerung (10° und 15°), die die Tabelle
+    // AluGrid_WindsafeBleche (Resources.resx) nennt, als Calnovia-Unterkonstruktion, wie
+    // ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia sie liest.
+    static void erzeugeCalnoviaUnterkonstruktion(string z)
+    {
+        var uk = new List<global::Calnovia.Artikel.Unterkonstruktion>();
+        foreach (var nr in new[] { "AG-WS10", "AG-WS15" })
+            uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Windblech " + nr.Substring(5) + "°" });
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.

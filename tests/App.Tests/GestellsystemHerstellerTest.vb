@@ -16,18 +16,23 @@ Public Class GestellsystemHerstellerTest
 
     ''' <summary>
     ''' Ein Satteldach 1800 x 1100 mm (klein, wie PVGeneratorTest es für Mono braucht), Ziegel,
-    ''' Sparren, 30°; das Gestellsystem so erzeugt, wie GestellsystemManager.erzeugeGestellsystem
+    ''' Sparren, 30° (oder ein Flachdach mit Kiesschüttung); das Gestellsystem so erzeugt, wie GestellsystemManager.erzeugeGestellsystem
     ''' es für den Hersteller tut; darauf eine Reihe aus 4 Modulen 400 x 600 mm (hochkant) ab der
     ''' linken unteren Ecke; jedes Modulfeld legt sein Gestell in die Dachelemente.
     ''' </summary>
-    Private Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe) As List(Of Controls.Rail)
+    Friend Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, Optional ByVal p_Flachdach As Boolean = False) As List(Of Controls.Rail)
         Using fenster As New Form()
             Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
-            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+            daten.Dachart = If(p_Flachdach, Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dachart.SATTELDACH)
+            daten.Dacheindeckung = If(p_Flachdach, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
             daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
             daten.DachNeigung_grad = 30
             daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            If p_Flachdach Then
+                ' das aktuelle Dach des Projekts, wie die Dachzeichnung es setzt (Calnovia liest daraus den Aufständerungswinkel)
+                ModPVscout.g_projekt.Daecherliste.Add(daten)
+                ModPVscout.setzeSelektiertesDachID(daten.ID)
+            End If
             Dim args As Object() = {p_Basis, daten}
             daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
             daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
