@@ -254,7 +254,12 @@ Partial Public Class FrmMain
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
-        Me.Controls.Add(Me.navRegisterkarten)
+        ' Die Registerkarten bringen sich beim Zeichnen nach vorn (RegisterkartenScrollable.BringToFront): in einem
+        ' eigenen Panel, sonst dockt der Inhaltsbereich vor ihnen und liegt unter ihnen (Klicks kamen nicht an).
+        Dim panRegisterkarten As New Galnelio.Controls.Panel() With {.Dock = DockStyle.Top, .Height = Me.navRegisterkarten.Height}
+        Me.navRegisterkarten.Dock = DockStyle.Fill
+        panRegisterkarten.Controls.Add(Me.navRegisterkarten)
+        Me.Controls.Add(panRegisterkarten)
         Me.Controls.Add(Me.menuBarMI)
         Me.Controls.Add(Me.statusBarSI)
         Me.MainMenuStrip = Me.menuBarMI
