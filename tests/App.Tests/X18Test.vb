@@ -29,4 +29,33 @@ Public Class X18Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Seite Stückliste, wie das Hauptfenster sie anbindet: beim Anzeigen holt sie die Stückliste
+    ''' des Projekts (ein Dach mit 12 verschalteten Modulen M-300) und zeigt ihre Position (vorher bekam
+    ''' sie den Text der Liste statt der Liste, und die Liste blieb leer).
+    ''' </summary>
+    <Fact>
+    Public Sub StuecklistenseiteZeigtDieStuecklisteDesEntwurfs()
+        Using l_Start As New W18Start()
+            Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung With {.ID = 1, .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-300", .Pmpp_W = 300},
+                                                                             .ListeModulfelder = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)}
+            l_Dach.ListePVModule = Enumerable.Range(0, 12).Select(Function(i) New Galnelio.Dachzeichnung.Data.PVModul With {.IstVerschaltet = True}).ToList()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Daecherliste.Clear()
+            ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                Dim l_Seite As New GUI.Warenkorb.UserStueckliste
+                l_Hauptfenster.addHandlers(l_Seite)
+
+                l_Seite.setAktiv()
+
+                Dim l_Zeile As System.Windows.Forms.ListViewItem = Assert.Single(l_Seite.lvListe.Items.Cast(Of System.Windows.Forms.ListViewItem)())
+                Assert.Equal("M-300", l_Zeile.SubItems(1).Text)
+                Assert.Equal("12", l_Zeile.SubItems(4).Text)
+            End Using
+        End Using
+    End Sub
+
 End Class

@@ -84,12 +84,12 @@ Partial Public Module ModPVscout
                 ' keine Stückliste -> Daten invalid, keinen Text anzeigen
                 If BOM Is Nothing Then
                     ' func is an Object and is called late-bound. It is called with no argument
-                    ' whenever no text can be shown, and with the text otherwise.
+                    ' whenever no list can be shown, and with the list otherwise (the page's delegateSchreibeWerte).
                     func.Invoke()
                     Exit Sub
                 End If
 
-                func.Invoke(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
+                func.Invoke(BOM)
 
             Else
                 func.Invoke()
@@ -124,8 +124,8 @@ Partial Public Module ModPVscout
                     Exit Sub
                 End If
 
-                ' The same formatting as the automatic list keeps both views consistent.
-                func.Invoke(BOM.toTextString(CultureInfo.CurrentCulture, c_AnzahlDatenbanken))
+                ' The list itself, as for the automatic list.
+                func.Invoke(BOM)
 
             Else
                 func.Invoke()
