@@ -237,8 +237,7 @@ Partial Public Class FrmMain
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
-        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: ein Eintrag der
-        ' Unternavigation sucht den Inhaltsbereich dort unter dem leeren Namen, und der
+        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: der
         ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
         Me.navUserMainFrameUserContainer.Name = ""
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill

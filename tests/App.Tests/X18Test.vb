@@ -58,4 +58,29 @@ Public Class X18Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Schritt "Direkteingabe" in der Unternavigation des Warenkorbs, wie der Anwender ihn anklickt:
+    ''' der Eintrag zeigt seine Seite im Inhaltsbereich (vorher suchte er den Inhaltsbereich unter dem
+    ''' leeren Namen, den die Steuerelementliste nie findet, und nichts geschah) und ist mit seiner
+    ''' Schrift bemessen (vorher hatte er keine: er blieb ungezeichnet 150 x 150 groß).
+    ''' </summary>
+    <Fact>
+    Public Sub UnternavigationZeigtDieSeiteDesSchritts()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.Show()
+                Dim l_Eintrag As Galnelio.Controls.Navigation.UserSubNavItem = l_Hauptfenster.navUserSubNavContainer.UserSubNavItemGroups.
+                    SelectMany(Function(g) g.ItemList).Single(Function(i) i.userControlName = "StuecklisteEingabe")
+
+                GetType(System.Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l_Eintrag, {EventArgs.Empty})
+
+                Assert.IsType(Of GUI.Warenkorb.UserManuelleBearbeitung)(l_Hauptfenster.navUserMainFrameUserContainer.SelectedElement)
+                Assert.True(l_Eintrag.Height < 150)
+            End Using
+        End Using
+    End Sub
+
 End Class

@@ -81,6 +81,8 @@ Partial Public Class UserSubNavItem
         Me.m_IsFirstLever = True
         Me.UserSubNavItems = New List(Of UserSubNavItem)
         Me.m_With = Me.Width
+        Me.m_Font = Style.Font.SubNav.getFont()
+        Me.m_FontActive = Style.Font.SubNav.getFontActive()
         Me.setColors()
     End Sub
 
@@ -94,6 +96,8 @@ Partial Public Class UserSubNavItem
         Me.m_isDialog = p_isDialog
         Me.UserSubNavItems = New List(Of UserSubNavItem)
         Me.m_With = Me.Width
+        Me.m_Font = Style.Font.SubNav.getFont()
+        Me.m_FontActive = Style.Font.SubNav.getFontActive()
         Me.setColors()
     End Sub
 
@@ -679,7 +683,7 @@ Partial Public Class UserSubNavItem
             If Me.IsFirstLever Then
                 Me.m_ParentGroup.DoUpdate()
                 Me.EnableChildrenItems()
-                TryCast(Me.Parent.Parent.Parent.Controls(""), UserMainFrame).setAktive(Me.userControlName, Me.ItemKey)
+                TryCast(Me.ParentForm, FrmMain).navUserMainFrameUserContainer.setAktive(Me.userControlName, Me.ItemKey)
             Else
                 Try
                     neuForm = Nothing
