@@ -83,4 +83,35 @@ Public Class X18Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Direkteingabe: der Knopf "Artikel hinzufügen" öffnet den Dialog zum Hinzufügen (vorher rief
+    ''' niemand die Handler der Seite an, und der Knopf tat nichts).
+    ''' </summary>
+    <Fact>
+    Public Sub DirekteingabeKnopfOeffnetArtikelHinzufuegen()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                Dim l_Seite As New GUI.Warenkorb.UserManuelleBearbeitung
+                l_Hauptfenster.addHandlers(l_Seite)
+                l_Hauptfenster.Controls.Add(l_Seite)
+                Dim l_Geoeffnet As System.Windows.Forms.Form = Nothing
+                ' der Dialog wird modal gezeigt: er wird gemerkt und geschlossen
+                Using l_Schliessen As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Schliessen.Tick, Sub()
+                                                      For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                          If l_Form.Modal Then l_Geoeffnet = l_Form : l_Form.Close()
+                                                      Next
+                                                  End Sub
+                    l_Schliessen.Start()
+                    l_Seite.buArtikelHinzufuegen.PerformClick()
+                End Using
+
+                Assert.IsType(Of FrmArtikelHinzufuegen)(l_Geoeffnet)
+            End Using
+        End Using
+    End Sub
+
 End Class

@@ -92,6 +92,14 @@ Public Class UserManuelleBearbeitung
     End Sub
 
 
+    ' Wie der Konstruktor der Stückliste: die Steuerelemente dieser Seite, dann ihre Handler (initHandler
+    ' rief sonst niemand: Artikel hinzufügen, Anzahl ändern, Löschen und Zurücksetzen taten nichts).
+    Public Sub New()
+        MyBase.New()
+        Me.InitializeComponent()
+        Me.initHandler()
+    End Sub
+
     Private Sub initHandler()
         AddHandler Me.cmArtikelHinzufuegen.Click, AddressOf Me.cmArtikelHinzufuegen_Click
         AddHandler Me.cmArtikelAnzahlAndern.Click, AddressOf Me.cmArtikelAnzahlAendern_Click
