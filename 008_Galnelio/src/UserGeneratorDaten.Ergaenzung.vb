@@ -1,6 +1,13 @@
 Partial Public Class UserGeneratorDaten
     Inherits Galnelio.UserControl
 
+    ''' <summary>Die Seite als Absender ihrer Generatordaten (ModPVscout.15 gibt sie dem Rückruf der Seite mit).</summary>
+    Public ReadOnly Property GeneratorDaten As UserGeneratorDaten
+        Get
+            Return Me
+        End Get
+    End Property
+
     ''' <summary>
     ''' Die Wahl der Dachart (RadioButtonDachartChanged) unter dem Namen, mit dem schreibeWerteAufGui
     ''' sie aufruft: p_doAction False setzt nur die Eingaben der Dachart.

@@ -65,8 +65,8 @@ Partial Public Class UserPVSpeicherFilter
 
         If Not ModPVscout.getAkkuDatabase Is Nothing Then
 
-            ' An empty database returns early and leaves m_PVSpeicherListe as it was, possibly
-            ' Nothing.
+            ' An empty database returns early and leaves m_PVSpeicherListe as it was (empty at
+            ' first).
             If ModPVscout.getAkkuDatabase.Count = 0 Then
                 Return
             End If

@@ -54,7 +54,7 @@ Partial Public Class UserPVSpeicherFilter
     ''' <summary>
     ''' Liste aller PVSpeicher
     ''' </summary>
-    Private m_PVSpeicherListe As List(Of Galnelio.Artikel.PvSpeicher)
+    Private m_PVSpeicherListe As New List(Of Galnelio.Artikel.PvSpeicher)
 
     ''' <summary>
     ''' Background worker zum laden der PVSpeicher

@@ -96,11 +96,11 @@ Namespace Galnelio.Controls
         End Sub
 
 
-        ''' <summary>Der Wert, den die Beschriftung zeigt (ihr Text; gerechnet wird mit ihm als Zahl).</summary>
+        ''' <summary>Der Zahlenwert, den die Beschriftung zeigt (gerechnet wird mit ihm als Zahl); leer, wenn sie keine Zahl zeigt (eine Beschriftung zeigt ihren übersetzten Text).</summary>
         <System.ComponentModel.Browsable(False)> _
         Public ReadOnly Property nf As String
             Get
-                Return Me.Text
+                Return If(IsNumeric(Me.Text), Me.Text, String.Empty)
             End Get
         End Property
 
