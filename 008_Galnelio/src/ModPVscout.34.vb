@@ -259,9 +259,11 @@ Partial Public Module ModPVscout
         Dim uebergabe As Galnelio.WetSynService.ZeitschritteUebergabe
         Dim rohdaten As ALVAVEL.Ertrag.Rohdaten = Nothing
 
-        ' An empty argument means the project's location, so g_projekt and its Standort must be
-        ' set.
-        If p_StandortIDKomplett = "" Then
+        ' An empty argument means the project's location; a project without location has no raw
+        ' data.
+        If p_StandortIDKomplett = "" AndAlso g_projekt.Standort Is Nothing Then
+            Return Nothing
+        ElseIf p_StandortIDKomplett = "" Then
             ' CType throws if the returned object is not Rohdaten; only Nothing leads to the early
             ' return.
             rohdaten = CType(getRohdatenAusDB(g_projekt.Standort.IDKomplett), ALVAVEL.Ertrag.Rohdaten)

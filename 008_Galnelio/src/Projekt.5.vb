@@ -487,8 +487,8 @@ Partial Public Class Projekt
             For Each Dze As Dachzeichnung In Daecherliste
                 ' Peak is divided by 1000 so the result is in kWp. For example, 20 modules at 400
                 ' gives 20 * 400 / 1000 = 8 kWp. The Integer module count is widened to Double by
-                ' the multiplication. A drawing whose PVModul is Nothing throws here.
-                sum_AnlagenLeistung += Dze.getAnzahlModule() * Dze.PVModul.Peak / 1000
+                ' the multiplication. A drawing without a module (a new roof) adds nothing.
+                If Dze.PVModul IsNot Nothing Then sum_AnlagenLeistung += Dze.getAnzahlModule() * Dze.PVModul.Peak / 1000
             Next
             Return sum_AnlagenLeistung
         End Get

@@ -41,7 +41,8 @@ Public Class NavigationTest
 
     ''' <summary>
     ''' Jeder Navigationsschritt (buildNavigation) im Hauptfenster, wie der Start es baut, mit einem
-    ''' neuen Projekt: ShowUserCtrl zeigt die Seite des Schritts ohne Fehler.
+    ''' neuen Projekt: ShowUserCtrl zeigt die Seite des Schritts ohne Fehler (die verlassene Seite
+    ''' gibt ihre Werte ab, die gezeigte lädt ihre).
     ''' </summary>
     <Fact>
     Public Sub Jeder_Schritt_zeigt_seine_Seite()
@@ -60,6 +61,30 @@ Public Class NavigationTest
                     End Try
                 Next
                 Assert.True(fehler.Count = 0, String.Join(vbLf, fehler))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Die Navigation lädt die Seite, die sie zeigt, und die verlassene Seite gibt ihre Werte ans
+    ''' Projekt: der Jahresverbrauch des Projekts steht auf der Verbrauchsseite, und ein dort
+    ''' eingegebener steht nach dem Wechsel zum nächsten Schritt im Projekt.
+    ''' </summary>
+    <Fact>
+    Public Sub Seitenwechsel_laedt_und_uebergibt_die_Werte()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = 3000D
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("Verbrauch", False)
+                Dim seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
+                Assert.Equal(3000.0, seite.tbGesamtverbauchJahr.getValueAsDouble(0))
+
+                seite.tbGesamtverbauchJahr.setValue(4500D)
+                hauptfenster.ShowUserCtrl("Projektdaten", False)
+                Assert.Equal(4500D, ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
             End Using
         End Using
     End Sub

@@ -45,8 +45,8 @@ Partial Public Class UserPreiskalkulation_PVscout
                 End If
             End If
 
-            'Haken
-            Dim haken As Calnovia.Artikel.Haken = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken)
+            'Haken (a roof without mounting system, as a new roof, has none)
+            Dim haken As Calnovia.Artikel.Haken = If(datenDachzeichnung.BasisGestellsystem Is Nothing, Nothing, DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken))
             If haken IsNot Nothing Then
                 Dim neuerHaken As Calnovia.Artikel.Haken = DirectCast(ModDatenbankCalnovia.getDatabaseHakenCalnovia(haken.Artikelnummer), Calnovia.Artikel.Haken)
                 If neuerHaken IsNot Nothing AndAlso neuerHaken.Preis <> haken.Preis Then

@@ -521,6 +521,16 @@ Partial Public Class UserMainFrame
         ' The main window answers SelectedIDChanged by showing the step again (gotoPage,
         ' G_dlgMain_NeueAuswahl); a step already shown raises nothing more, or that never ends.
         If aktiv Is Me.SelectedElement Then Exit Sub
+        ' The page left hands its data on, the page shown loads its data (whether the page may be
+        ' left, allowToNavigate, the navigation asks before: FrmMain.isCurrentControlAllowToNavigate).
+        ' A page that fails at it is logged and the step is still shown, as the main window's
+        ' navigation (gotoID) goes on after errors.
+        Dim bisher As IControlUserMainFrame = TryCast(Me.SelectedElement, IControlUserMainFrame)
+        Try
+            If bisher IsNot Nothing Then bisher.setDeaktiv()
+        Catch ex As Exception
+            Galnelio.Log.Log.Add(ex.ToString())
+        End Try
         For Each eintrag As DictionaryEntry In Me.Elements
             If eintrag.Value IsNot aktiv Then CType(eintrag.Value, Control).Visible = False
         Next
@@ -528,6 +538,11 @@ Partial Public Class UserMainFrame
         aktiv.BringToFront()
         Me.AktiveName = aktiv.Name
         Me.SelectedElement = aktiv
+        Try
+            If TypeOf aktiv Is IControlUserMainFrame Then CType(aktiv, IControlUserMainFrame).setAktiv()
+        Catch ex As Exception
+            Galnelio.Log.Log.Add(ex.ToString())
+        End Try
         RaiseEvent SelectedIDChanged(p_name, p_key, TryCast(aktiv, IControlUserMainFrame))
     End Sub
 
