@@ -36,7 +36,8 @@ Public Class Button
     Protected m_BorderColorMouseDown As Color
     Protected m_BorderInnerColorDown As Color
 
-    Protected m_Font As Font
+    ' The caption font, from Style as ButtonLanguage takes it (DoPaintOld drew with Nothing and failed).
+    Protected m_Font As Font = Style.Font.Button.getFont
 
     Protected Const c_BorderInnerOffsetDown As Integer = 2
     Protected Const c_BorderInnerOffsetEnter As Integer = 1
