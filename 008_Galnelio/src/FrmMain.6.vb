@@ -134,7 +134,7 @@ Partial Public Class FrmMain
         If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' The drawing receives the main form as sender and empty arguments, not the menu and
             ' its original arguments. Code in the drawing must not depend on either.
-            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtGestellsystem(Me, EventArgs.Empty)
+            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).AktiviereAnsichtGestellsystemEbene(Me, EventArgs.Empty)
         End If
 
     End Sub
@@ -142,7 +142,7 @@ Partial Public Class FrmMain
         ' As with the rack view, the module view only reaches a roof drawing that is the selected
         ' tab.
         If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).menuDachzeichnungAnsichtModul(Me, EventArgs.Empty)
+            TryCast(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).AktiviereAnsichtModulEbene(Me, EventArgs.Empty)
         End If
 
     End Sub

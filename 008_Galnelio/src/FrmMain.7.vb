@@ -16,25 +16,25 @@ Partial Public Class FrmMain
     Private Sub menuDachzeichnungAnsichtSeite(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' The form and EventArgs.Empty are passed instead of the menu's sender and arguments.
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ZoomDefault(Me, EventArgs.Empty)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomFit()
         End If
     End Sub
 
     Private Sub menuDachzeichnungCut(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).cutUp()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).schneideSelectionAus()
         End If
     End Sub
 
     Private Sub menuDachzeichnungCopy(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).copyModule()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).kopiereSelection()
         End If
     End Sub
 
     Private Sub menuDachzeichnungPaste(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).pasteModule()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).fuegeSelectionEin()
         End If
     End Sub
 
@@ -53,26 +53,26 @@ Partial Public Class FrmMain
     Private Sub menuDachzeichnungHistoryPre(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' Undo and redo get the menu's own sender and arguments passed through.
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).HistoryPre(sender, e)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).einSchrittVor(sender, e)
         End If
     End Sub
 
     Private Sub menuDachzeichnungHistoryBack(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).HistoryBack(sender, e)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).einSchrittZurueck(sender, e)
         End If
     End Sub
 
     Private Sub menuDachzeichnungZoomIn(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             ' Zooming goes to the inner roof drawing, not to the child window itself.
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.ZoomIn(Me, EventArgs.Empty)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomIn()
         End If
     End Sub
 
     Private Sub menuDachzeichnungZoomOut(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomOut(Me, EventArgs.Empty)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.zoomOut()
         End If
     End Sub
 
@@ -99,9 +99,8 @@ Partial Public Class FrmMain
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
             objRoof = CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung
         ElseIf Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.Auslegung.UserStrangverschaltung Then
-            ' From a string wiring view, the roof is reached through the layout's inverter, its
-            ' string circuit and that circuit's module area.
-            objRoof = CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung).ActiveAuslegung.objWechselrichter.objParentStrSchaltung.ObjParentModuleArea
+            ' From a string wiring view, the roof is the view's own drawing (Roof1).
+            objRoof = CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.Auslegung.UserStrangverschaltung).Roof1
         Else
             objRoof = Nothing
         End If
@@ -110,25 +109,9 @@ Partial Public Class FrmMain
             Exit Sub
         End If
 
-        ' Each result is cleared on its own before the list is emptied, because emptying the list
-        ' only drops the references to the results.
-        For Each obj As UserModuleObstacle In objRoof.Verschaltung.lstVerschattungsergebnisse
-            obj.clear()
-        Next
-        objRoof.Verschaltung.lstVerschattungsergebnisse.Clear()
-        ' The wiring is rebuilt only from a roof drawing, and only when it has no current layout
-        ' or that layout's type is not "BackValue". Short-circuiting keeps a missing layout from
-        ' being read. From a string wiring view the results are cleared but the wiring is never
-        ' rebuilt.
-        If TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung AndAlso _
-            (CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung Is Nothing OrElse _
-             Not CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DachZeichnung.CurrentUserAuslegung.ObjWechselrichter.Strangverschaltung.Auslegungsart = "BackValue") Then
-            ' A wait cursor is shown while the wiring is rebuilt and reset to the default
-            ' afterwards.
-            Me.Cursor = Cursors.WaitCursor
-            objRoof.updateVerschaltung()
-            Me.Cursor = Cursors.Default
-        End If
+        ' The roof's stored shadows (006 RoofElemente) are cleared and the drawing redrawn.
+        objRoof.RoofElemente1.clearSchatten()
+        objRoof.UpdateBackground()
 
     End Sub
 
@@ -138,55 +121,55 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub menuDachzeichnungModulAnbauenLinks(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleLinks(p_anZahlAnzubauenderModule)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).baueModulAnLinks(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenRechts(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleRechts(p_anZahlAnzubauenderModule)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).baueModulAnRechts(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenUnten(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModulUnten(p_anZahlAnzubauenderModule)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).baueModulAnUnten(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulAnbauenOben(ByVal sender As Object, ByVal e As EventArgs, ByVal p_anZahlAnzubauenderModule As Integer)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).addModuleOben(p_anZahlAnzubauenderModule)
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).baueModulAnOben(p_anZahlAnzubauenderModule)
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenLinks(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulLinks()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ShiftLeftSelectedModul()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenRechts(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulRechts()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ShiftRightSelectedModul()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenUnten(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulUnten()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ShiftDownSelectedModul()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulVerschiebenOben(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).verschiebeModulOben()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).ShiftUpSelectedModul()
         End If
     End Sub
 
     Private Sub menuDachzeichnungModulDelete(ByVal sender As Object, ByVal e As EventArgs)
         If Not Me.navUserMainFrameUserContainer.SelectedElement Is Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is GUI.PVGenerator.UserDachZeichnung Then
-            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).lschModule()
+            CType(Me.navUserMainFrameUserContainer.SelectedElement, GUI.PVGenerator.UserDachZeichnung).DeleteSelectedModulOrAllModul()
         End If
     End Sub
 End Class

@@ -74,8 +74,6 @@ Namespace Data
         Protected Overridable Function getTempListePunkte3DOhneZ_m(ByVal p_DachEckpunkte As List(Of RoofPoint)) As List(Of Point3D)
             Dim tempListePunkte3D As List(Of Point3D) = New List(Of Point3D)
 
-            Dim test As PointF
-            test = p_DachEckpunkte(0).ListeEckpunkteVonLinksUnten_m(0)
             For Each tempPunkt As PointF In getEckpunkteVonLinksUnten_m.PathPoints
                 tempListePunkte3D.Add(New Point3D(CDec(tempPunkt.X), CDec(tempPunkt.Y), 0))
             Next

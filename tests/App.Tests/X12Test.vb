@@ -1,0 +1,72 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Galnelio.Zeichnung.Verschattung
+Imports Xunit
+
+''' <summary>
+''' Issue 12 im laufenden Programm: die mitgelieferte Moduldatenbank in der Modulauswahl, der
+''' Jahresschatten der Dachzeichnung über das Menü des Hauptfensters.
+''' </summary>
+Public Class X12Test
+
+    Private Const c_Privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ''' <summary>
+    ''' Der Jahresschatten, wie das Menü der Dachzeichnung ihn anstößt (FrmMain.calcVerschattungJahresschatten
+    ''' auf der Seite "FrmDach"), für einen Kamin auf dem Dach am Standort des Projekts (50° N, 15° O,
+    ''' UTC+1): die Zeichnung zeigt Schatten, und jeder ist der, den 006's doCalcShading für denselben
+    ''' Kamin, dasselbe Dach und denselben Zeitpunkt gibt.
+    ''' </summary>
+    <Fact>
+    Public Sub Jahresschatten_UeberDasMenue_GleichDoCalcShading()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
+            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
+            ModPVscout.g_projekt.Standort.ZeitZone = 1
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+
+                ' klein gehalten (Mono's GDI+, siehe PVGeneratorTest): 1,8 m x 1,1 m
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                Dim kamin As Galnelio.Dachzeichnung.Data.Dachobjekt = daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0)
+                seite.AddPVDisturbObject(kamin)
+
+                GetType(FrmMain).GetMethod("calcVerschattungJahresschatten", c_Privat).Invoke(hauptfenster, New Object() {Nothing, EventArgs.Empty})
+
+                Dim schatten As List(Of Galnelio.Dachzeichnung.Data.Shadow) = seite.Roof1.RoofElemente1.getSchatten()
+                Assert.NotNull(schatten)
+                Assert.NotEmpty(schatten)
+
+                Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = seite.Roof1.getDatenDachzeichnung(seite.Roof1.DatenZeichnung, False, True)
+                Dim einstellungen As Galnelio.Settings = ModPVscout.g_SettingsApplication
+                For Each s As Galnelio.Dachzeichnung.Data.Shadow In schatten
+                    Dim objekt As Galnelio.Verschattung.IShady = dach.getAllIShady().Find(Function(o) o.getShadyID() = s.ShadyID)
+                    ' calcVerschattung rechnet Grad in Bogenmaß um (Ausrichtung, Neigung, Mindesthöhen der Sonne)
+                    Dim erwartet As Galnelio.Dachzeichnung.Data.Shadow = ModVerschattung.doCalcShading(1, 50, 15,
+                        Math.PI * CDbl(einstellungen.VerschattungMinimaleElevationUeberHorizont_grad) / 180,
+                        Math.PI * CDbl(einstellungen.VerschattungMinimaleElevationUeberDach_grad) / 180,
+                        einstellungen.VerschattungSonnenstandsalgorithmus,
+                        Math.PI * dach.Ausrichtung_grad / 180, Math.PI * dach.DachNeigung_grad / 180,
+                        dach.Hoehe_mm / 1000.0, CDbl(dach.dachBreite_mm / 1000D), CDbl(dach.dachTiefe_mm / 1000D),
+                        objekt, s.Moment, False)
+                    Assert.Equal(erwartet.SolarHeight, s.SolarHeight)
+                    Assert.Equal(erwartet.SolarAzimuth, s.SolarAzimuth)
+                    Assert.Equal(erwartet.ShadowPoints_m, s.ShadowPoints_m)
+                Next
+            End Using
+        End Using
+    End Sub
+
+End Class
