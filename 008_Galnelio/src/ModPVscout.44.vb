@@ -58,7 +58,7 @@ Partial Public Module ModPVscout
             Projekterstellung.ModPVScoutAllgemein.ArtikelListen.WarmListUp_WR_und_PVM(g_projekt)
 
             '//-----------------------------------
-            Dim listeWR As List(Of PVscout.Artikel.Wechselrichter) = DirectCast(p_e, List(Of PVscout.Artikel.Wechselrichter))
+            Dim listeWR As List(Of PVscout.Artikel.Wechselrichter) = DirectCast(DirectCast(p_e, System.ComponentModel.DoWorkEventArgs).Argument, List(Of PVscout.Artikel.Wechselrichter))
 
             Dim uebergabeParameterKombinationen As UebergabeParameter_getKombinationen = CType(UebergabeParamKombinationMehrereDaecher(g_SettingsApplication.isExperteAuslegung), UebergabeParameter_getKombinationen)
 

@@ -487,6 +487,7 @@ Partial Public Module ModPVscout
     ''' Gibt alle Freischalter der Freischalterdatenbank als IFreischalter zurück (wie getElektrikIModulverteiler).
     ''' </summary>
     Public Function getElektrikIFreischalter() As List(Of Galnelio.Interface.Elektrik.IFreischalter)
+        If getFreischalterDatabase() Is Nothing Then Return Nothing
         Return getFreischalterDatabase.ConvertAll(Of Galnelio.Interface.Elektrik.IFreischalter)(New Converter(Of PVscout.Artikel.Freischalter, Galnelio.Interface.Elektrik.IFreischalter)(AddressOf ConvertFreischalter))
     End Function
 
