@@ -267,6 +267,7 @@ Partial Module ModPVscout
             g_dlgMain.setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
             CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+            g_dlgMain.setAnsichtAktiv(True)
             g_dlgMain.DoPropertyChanged()
             Return True
         Catch ex As Exception

@@ -81,6 +81,9 @@ Partial Public Class PrintRangeDachzeichnung
 
 		m_DDZ = p_DDZ
 		m_schwarzweiss = p_schwarzweiss
+		initFarben()
+		initPinsel()
+		initStifte()
 
 		initAnzahlDict()
 

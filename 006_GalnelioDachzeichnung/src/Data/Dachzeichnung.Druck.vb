@@ -20,6 +20,11 @@ Namespace Data
                     Return m_Dachart IsNot Nothing AndAlso m_Dachart = Galnelio.Typ.Dachart.FLACHDACH
                 End Get
             End Property
+            Public ReadOnly Property IstFassade As Boolean
+                Get
+                    Return m_Dachart IsNot Nothing AndAlso m_Dachart = Galnelio.Typ.Dachart.FASSADE
+                End Get
+            End Property
             ''' <summary>Ein Flachdach mit eigener Neigung: die Dacharten kennen keines.</summary>
             Public ReadOnly Property IstFlachdachMitNeigung As Boolean
                 Get

@@ -315,7 +315,12 @@ Namespace PVscout.Dachzeichnung
         Public Property NummerIntern As Integer
         Public Property Nummer As Integer
         Public Property Index As Integer
-        Public Property Dach As Object
+        ''' <summary>The roof's form, as the print of the drawing reads it (Dach.IstFlachdach, Dach.IstFassade).</summary>
+        Public ReadOnly Property Dach As DachformDaten
+            Get
+                Return Me.Dachform
+            End Get
+        End Property
 
         Public Function getDach() As Object
             Return Me.Dach
