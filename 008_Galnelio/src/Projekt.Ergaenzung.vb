@@ -343,7 +343,8 @@ Partial Public Class Projekt
     End Class
     Private m_MindestDachneigung As Mindestwert
 
-    ' Projekt.8.vb isPrintable: the selected layout with its counts of parallel and serial rows;
+    ' Projekt.8.vb isPrintable: the selected layout with its counts of parallel and serial rows
+    ' (strings side by side and modules in a string, of the chosen combination's first wiring);
     ' Nothing until a layout is chosen, so the project is not printable before.
     Public Class Reihenanzahl
         Public Property Anzahl As Integer
@@ -352,7 +353,13 @@ Partial Public Class Projekt
         Public Property IsReihenParallel As New Reihenanzahl
         Public Property IsReihenSeriell As New Reihenanzahl
     End Class
-    Public Property SelectedAuslegung As Auslegungsauswahl
+    Public ReadOnly Property SelectedAuslegung As Auslegungsauswahl
+        Get
+            If Kombination Is Nothing OrElse Kombination.getKombination(0) Is Nothing OrElse Kombination.getKombination(0).getVerschaltungen(False).Count = 0 Then Return Nothing
+            Dim l_Klemme As Galnelio.Auslegung.Anschlussklemme.Data = Kombination.getKombination(0).getVerschaltungen(False)(0).ArrAnschlussklemmen.ArrAnschlussklemmen(0)
+            Return New Auslegungsauswahl With {.IsReihenParallel = New Reihenanzahl With {.Anzahl = l_Klemme.AnzStrings}, .IsReihenSeriell = New Reihenanzahl With {.Anzahl = l_Klemme.AnzModuleProString}}
+        End Get
+    End Property
 
     ' Projekt.2.vb (older RallaTix files): the key of the end piece among the rack's temporary
     ' article numbers; a key, so it holds its own name.

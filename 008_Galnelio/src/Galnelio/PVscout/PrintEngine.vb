@@ -22,9 +22,10 @@ Namespace Galnelio.PVscout
     End Enum
 
     ''' <summary>
-    ''' Vom Anwender vorgegebene Anzahl je Druckteil (Schlüssel: Nummer des Druckteils).
+    ''' Vom Anwender vorgegebene Anzahl je Druckteil (Schlüssel: Nummer des Druckteils); bis er sie
+    ''' vorgibt (Präsentationsseite), jeder Teil einmal: die Bereiche lesen ihre Anzahl ungeprüft.
     ''' </summary>
-    Public Shared dictAnzahlen As Dictionary(Of Integer, Integer)
+    Public Shared dictAnzahlen As Dictionary(Of Integer, Integer) = System.Enum.GetValues(GetType(DruckAuswahl.enumWasIstZuDrucken)).Cast(Of Integer).ToDictionary(Function(p_Teil) p_Teil, Function(p_Teil) 1)
 
     Protected m_FontInfoblock As Font
     Protected m_FontInfoblockBeschreibung As Font
