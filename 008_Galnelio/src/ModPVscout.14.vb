@@ -380,11 +380,9 @@ Partial Public Module ModPVscout
                     If g_projekt.getProjektname() IsNot Nothing Then
                         ' Dateiname des Projekts ohne Pfad und Endung
                         fileE = g_projekt.getProjektname().Split("\"c).Last()
-                        ' The project file name is cut before ".pvscfg". Example:
-                        ' "C:\p\Haus.pvscfg" with roof "Süd" gives "Haus_Süd.dxf". A name without
-                        ' ".pvscfg" makes Substring throw, which the outer Catch reports, and the
-                        ' remaining roofs get no path.
-                        _kopierzeilen = fileE.Substring(0, fileE.IndexOf(".pvscfg")) & "_" & f.Name & ".dxf"
+                        ' The project file name is cut before its extension (.pvs). Example:
+                        ' "C:\p\Haus.pvs" with roof "Süd" gives "Haus_Süd.dxf".
+                        _kopierzeilen = fileE.Substring(0, fileE.IndexOf(ApplicationFileInfo.Dateiendung)) & "_" & f.Name & ".dxf"
                     End If
 
                     _spaltenkopf = System.IO.Path.Combine(CStr(filepath), CStr(_kopierzeilen))

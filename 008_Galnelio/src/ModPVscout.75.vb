@@ -633,6 +633,7 @@ Module ModPVscout
         Add_eventWirtschaftlichkeitsDatenSpeichern(p_frmMain, New FrmMain.eventWirtschaftlichkeitsDatenSpeichernEventHandler(AddressOf g_dlgMain_userWirtschaftlichkeitsDatenSpeichernn))
         Add_eventStuecklisteStuecklistenExportStart(p_frmMain, New FrmMain.eventStuecklisteStuecklistenExportStartEventHandler(AddressOf stuecklisteStuecklistenExportStart))
         Add_eventERPExportStart(p_frmMain, New FrmMain.eventERPExportStartEventHandler(AddressOf starteERPExport))
+        Add_eventCADExportStart(p_frmMain, New FrmMain.eventCADExportStartEventHandler(AddressOf CADExportStart))
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))

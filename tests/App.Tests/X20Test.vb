@@ -25,7 +25,7 @@ Public Class X20Test
             l_Punkt.ListeEckpunkteVonLinksUnten_m.Add(l_Ecke)
             l_Dach.ListeDachEckpunkte.Add(l_Punkt)
         Next
-        Dim l_Modul As New Galnelio.Artikel.PVModul With {.Pmpp_W = 400D}
+        Dim l_Modul As New Galnelio.Artikel.PVModul With {.Pmpp_W = 400D, .Artikelnummer = "M-400"}
         l_Dach.PVModul = l_Modul
         Dim l_Feld As New Galnelio.Dachzeichnung.Data.Modulfield() With {.PVModuleNebeneinander = 6, .PVModuleUebereinander = 2}
         l_Feld.ListeEckpunkteVonLinksUnten_m = New List(Of Drawing.PointF) From {New Drawing.PointF(1, 1), New Drawing.PointF(8.2F, 1), New Drawing.PointF(8.2F, 4.6F), New Drawing.PointF(1, 4.6F)}
