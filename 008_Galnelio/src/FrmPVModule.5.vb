@@ -161,7 +161,7 @@ Partial Public Class FrmPVModule
 
 			' Without a list subscriber nothing is saved, only a status message is shown.
 			If eventhandlerModuleListe Is Nothing Then
-				Me.setStatus(membersprache.getString(60450))
+				Me.setStatus(Me.getLanguageString(60450))
 			Else
 				If Me.checkPflichteingaben Then
 
@@ -190,9 +190,9 @@ Partial Public Class FrmPVModule
 
 	Private Sub comboZellTechnologie_SelectedIndexChanged(sender As Object, e As EventArgs)
 		' The indices rely on the order of the entries in comboNumberCells.
-		If Me.PVModul.Zellen.Typ = Galnelio.Typ.Zellen.DUENNFILM Then
+		If Me.PVModul.Technologie = Galnelio.Typ.Zellen.DUENNFILM Then
 			Me.comboNumberCells.SelectedIndex = 1
-		ElseIf Me.PVModul.Zellen.Typ = Galnelio.Typ.Zellen.TANDEM Then
+		ElseIf Me.PVModul.Technologie = Galnelio.Typ.Zellen.TANDEM Then
 			Me.comboNumberCells.SelectedIndex = 2
 		Else
 			Me.comboNumberCells.SelectedIndex = 0

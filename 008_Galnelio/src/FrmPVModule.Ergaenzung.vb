@@ -35,6 +35,55 @@ Partial Public Class FrmPVModule
         End Get
     End Property
 
+    ''' <summary>Wahr, solange die Maske gefüllt wird: dann rechnen calcPMPP und calcZellen nichts nach.</summary>
+    Private isInitialized As Boolean
+
+    Private ReadOnly errProvider As New ErrorProvider()
+
+    ''' <summary>Der Hersteller des Moduls, wie die Maske ihn zeigt (getBenutzerPVModul).</summary>
+    Private Function getHersteller() As String
+        Return Me.tb_Hersteller.Text.Trim()
+    End Function
+
+    ''' <summary>Vor dem Speichern (buSave_Click): alte Status-Meldungen der Bearbeitung werden gelöscht.</summary>
+    Private Sub InfoModus()
+        Me.resetStatus()
+    End Sub
+
+    ''' <summary>Nach der Meldung "Modul schon vorhanden" darf der Benutzer wieder eingeben (testeObPVModuleSchonVorhandenIst).</summary>
+    Private Sub releaseLockOnUserInterface()
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub refreshUserInterface()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Zeigt die Warnung zur Zellenzahl (labWarningZellen), wenn die eingegebene Zellenzahl (es_Gr) um mehr als
+    ''' m_AbweichungZellen von der aus der Spannung berechneten (te_Gr / m_Zellspannung, calcZellen) abweicht.
+    ''' </summary>
+    Private Sub abw_es2calcZellen()
+        If Me.m_Zellspannung = 0 Then Exit Sub
+        Me.labWarningZellen.Visible = Math.Abs(Me.es_Gr.getValueAsDecimal - Me.te_Gr.getValueAsDecimal / Me.m_Zellspannung) > Me.m_AbweichungZellen
+    End Sub
+
+    ''' <summary>Das PV-Modul der Maske: gelesen wie getBenutzerPVModul; gesetzt wird es gezeigt, Nothing leert die Felder (buReset_Click).</summary>
+    Private Property PVModul As Galnelio.Artikel.PVModul
+        Get
+            Return Me.getBenutzerPVModul()
+        End Get
+        Set(ByVal value As Galnelio.Artikel.PVModul)
+            If value IsNot Nothing Then
+                Me.ZeigePVModul(value)
+            Else
+                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Pmpp, Me.tb_Impp, Me.tb_Isc, Me.tb_Umpp, Me.tb_Uoc, Me.tb_TKImpp, Me.tb_TKIsc, Me.tb_TKUmpp, Me.tb_TKUoc, Me.tb_Laenge, Me.tb_Breite, Me.tb_Gewicht, Me.tb_Dicke, Me.tb_EtaSTC, Me.tb_UmaxSystem, Me.tb_Preis}
+                    l_Feld.Text = String.Empty
+                Next
+            End If
+        End Set
+    End Property
+
     Private Shared Function leseZahl(ByVal p_Feld As System.Windows.Forms.TextBox) As Decimal
         Dim wert As Decimal
         If Decimal.TryParse(p_Feld.Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, wert) Then Return wert

@@ -47,8 +47,8 @@
     Friend WithEvents labWarningWerte As Galnelio.Controls.LabelLanguage
     Friend WithEvents labWarningZellen As Galnelio.Controls.LabelLanguage
     Friend WithEvents tbdiPMPP As Galnelio.Controls.TextBox
-    Friend WithEvents tbdiTempKoeffIMPP As Galnelio.Controls.TextBox
-    Friend WithEvents tbdiTempKoeffIsc As Galnelio.Controls.TextBox
+    Friend WithEvents tbdiTempKoeffIMPP As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbdiTempKoeffIsc As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbdiIsc As Galnelio.Controls.TextBox
     Friend WithEvents tbdiLaenge As Galnelio.Controls.TextBox
     Friend WithEvents tbdiBreite As Galnelio.Controls.TextBox
@@ -58,9 +58,9 @@
     Friend WithEvents ModuleMengeTextbox As Galnelio.Controls.TextBox
     Friend WithEvents PVmoduleZellenTextbox As Galnelio.Controls.TextBox
     Friend WithEvents PVmoduleSpannungTextbox As Galnelio.Controls.TextBox
-    Friend WithEvents TextBoxArtikelnummer As Galnelio.Controls.TextBox
-    Friend WithEvents TextBoxBezeichnungDeutsch As Galnelio.Controls.TextBox
-    Friend WithEvents TextBoxBezeichnungEnglisch As Galnelio.Controls.TextBox
+    Friend WithEvents TextBoxArtikelnummer As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxBezeichnungDeutsch As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxBezeichnungEnglisch As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents TextBoxName As Galnelio.Controls.TextBox
     Friend WithEvents TextBoxBezeichnung As Galnelio.Controls.TextBox
     Friend WithEvents TextBox_TKIsc As Galnelio.Controls.TextBox
@@ -132,7 +132,8 @@
         Me.buCloseCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseCopy", .Visible = False}
         Me.buLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLoeschen", .Visible = False}
         Me.buEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEdit", .Visible = False}
-        Me.buSave = New Galnelio.Controls.ButtonLanguage() With {.Name = "buSave", .Visible = False}
+        Me.buSave = Me.ButtonEdit1
+        AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
         Me.buLaenderfreigabe = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLaenderfreigabe", .Visible = False}
         Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy", .Visible = False}
         Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport", .Visible = False}
@@ -181,21 +182,21 @@
         Me.es_Gr = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "es_Gr", .Visible = False}
         Me.te_Gr = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "te_Gr", .Visible = False}
         Me.PVmoduleLeerlaufspannungTextbox = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "PVmoduleLeerlaufspannungTextbox", .Visible = False}
-        Me.TextBoxTkImpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxTkImpp", .Visible = False}
-        Me.TextBoxImpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxImpp", .Visible = False}
-        Me.TextBoxIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxIsc", .Visible = False}
-        Me.TextBoxPNenn = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxPNenn", .Visible = False}
-        Me.TextBoxVmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxVmpp", .Visible = False}
-        Me.TextBoxTkIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxTkIsc", .Visible = False}
-        Me.TextBoxTkVmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxTkVmpp", .Visible = False}
-        Me.TextBoxTkVoc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxTkVoc", .Visible = False}
-        Me.TextBoxVoc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxVoc", .Visible = False}
-        Me.TextBoxLaenge = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxLaenge", .Visible = False}
-        Me.TextBoxBreite = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxBreite", .Visible = False}
-        Me.TextBoxGewicht = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxGewicht", .Visible = False}
-        Me.TextBoxHoehe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxHoehe", .Visible = False}
-        Me.TextBoxWirkungsgrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxWirkungsgrad", .Visible = False}
-        Me.TextBoxMaxSystemspannung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxMaxSystemspannung", .Visible = False}
+        Me.TextBoxTkImpp = Me.tb_TKImpp
+        Me.TextBoxImpp = Me.tb_Impp
+        Me.TextBoxIsc = Me.tb_Isc
+        Me.TextBoxPNenn = Me.tb_Pmpp
+        Me.TextBoxVmpp = Me.tb_Umpp
+        Me.TextBoxTkIsc = Me.tb_TKIsc
+        Me.TextBoxTkVmpp = Me.tb_TKUmpp
+        Me.TextBoxTkVoc = Me.tb_TKUoc
+        Me.TextBoxVoc = Me.tb_Uoc
+        Me.TextBoxLaenge = Me.tb_Laenge
+        Me.TextBoxBreite = Me.tb_Breite
+        Me.TextBoxGewicht = Me.tb_Gewicht
+        Me.TextBoxHoehe = Me.tb_Dicke
+        Me.TextBoxWirkungsgrad = Me.tb_EtaSTC
+        Me.TextBoxMaxSystemspannung = Me.tb_UmaxSystem
         Me.Textbox_Uoc_stc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "Textbox_Uoc_stc", .Visible = False}
         Me.TxtBoxUmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TxtBoxUmpp", .Visible = False}
         Me.txtIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtIsc", .Visible = False}
@@ -212,8 +213,8 @@
         Me.labWarningWerte = New Galnelio.Controls.LabelLanguage() With {.Name = "labWarningWerte", .Visible = False}
         Me.labWarningZellen = New Galnelio.Controls.LabelLanguage() With {.Name = "labWarningZellen", .Visible = False}
         Me.tbdiPMPP = New Galnelio.Controls.TextBox() With {.Name = "tbdiPMPP", .Visible = False}
-        Me.tbdiTempKoeffIMPP = New Galnelio.Controls.TextBox() With {.Name = "tbdiTempKoeffIMPP", .Visible = False}
-        Me.tbdiTempKoeffIsc = New Galnelio.Controls.TextBox() With {.Name = "tbdiTempKoeffIsc", .Visible = False}
+        Me.tbdiTempKoeffIMPP = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tbdiTempKoeffIMPP", .Visible = False}
+        Me.tbdiTempKoeffIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tbdiTempKoeffIsc", .Visible = False}
         Me.tbdiIsc = New Galnelio.Controls.TextBox() With {.Name = "tbdiIsc", .Visible = False}
         Me.tbdiLaenge = New Galnelio.Controls.TextBox() With {.Name = "tbdiLaenge", .Visible = False}
         Me.tbdiBreite = New Galnelio.Controls.TextBox() With {.Name = "tbdiBreite", .Visible = False}
@@ -223,9 +224,9 @@
         Me.ModuleMengeTextbox = New Galnelio.Controls.TextBox() With {.Name = "ModuleMengeTextbox", .Visible = False}
         Me.PVmoduleZellenTextbox = New Galnelio.Controls.TextBox() With {.Name = "PVmoduleZellenTextbox", .Visible = False}
         Me.PVmoduleSpannungTextbox = New Galnelio.Controls.TextBox() With {.Name = "PVmoduleSpannungTextbox", .Visible = False}
-        Me.TextBoxArtikelnummer = New Galnelio.Controls.TextBox() With {.Name = "TextBoxArtikelnummer", .Visible = False}
-        Me.TextBoxBezeichnungDeutsch = New Galnelio.Controls.TextBox() With {.Name = "TextBoxBezeichnungDeutsch", .Visible = False}
-        Me.TextBoxBezeichnungEnglisch = New Galnelio.Controls.TextBox() With {.Name = "TextBoxBezeichnungEnglisch", .Visible = False}
+        Me.TextBoxArtikelnummer = Me.tb_Artikelnummer
+        Me.TextBoxBezeichnungDeutsch = Me.tb_Beschreibung_DE
+        Me.TextBoxBezeichnungEnglisch = Me.tb_Beschreibung_EN
         Me.TextBoxName = New Galnelio.Controls.TextBox() With {.Name = "TextBoxName", .Visible = False}
         Me.TextBoxBezeichnung = New Galnelio.Controls.TextBox() With {.Name = "TextBoxBezeichnung", .Visible = False}
         Me.TextBox_TKIsc = New Galnelio.Controls.TextBox() With {.Name = "TextBox_TKIsc", .Visible = False}
@@ -254,6 +255,11 @@
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.buExport, Me.buImport, Me.buEditNichtEigeneModul, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultModul, Me.buReset, Me.buCloseCopy, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buLaenderfreigabe, Me.buCopy, Me.lvListeImportExport, Me.lvListeCopy, Me.lvListeOverview, Me.chkKurzeSeiteKlemmen, Me.labHinweisZuDenEinheiten, Me.labAktuell, Me.labZellTechnologie, Me.labModulRahmen, Me.labZellMaterial, Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Impp, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_TKIsc, Me.tb_TKImpp, Me.tb_Pmpp, Me.tb_Isc, Me.tb_UmaxSystem, Me.tb_TKUmpp, Me.tb_TKUoc, Me.tb_EtaSTC, Me.tb_Preis, Me.tb_Uoc, Me.tb_Umpp, Me.comboAktuell, Me.comboModulRamen, Me.comboZellTechnologie, Me.comboZellMaterial, Me.upSuche, Me.tb_Dicke, Me.tb_Breite, Me.tb_Laenge, Me.tb_Gewicht, Me.txtVPMPP, Me.txtIMPP, Me.txtPMPP, Me.txtVOC, Me.txtBreite, Me.txtLaenge, Me.txtEtaStc, Me.tbdiIMPP, Me.tbdiUMPP, Me.es_Gr, Me.te_Gr, Me.PVmoduleLeerlaufspannungTextbox, Me.TextBoxTkImpp, Me.TextBoxImpp, Me.TextBoxIsc, Me.TextBoxPNenn, Me.TextBoxVmpp, Me.TextBoxTkIsc, Me.TextBoxTkVmpp, Me.TextBoxTkVoc, Me.TextBoxVoc, Me.TextBoxLaenge, Me.TextBoxBreite, Me.TextBoxGewicht, Me.TextBoxHoehe, Me.TextBoxWirkungsgrad, Me.TextBoxMaxSystemspannung, Me.Textbox_Uoc_stc, Me.TxtBoxUmpp, Me.txtIsc, Me.txtUmpp, Me.txtUoc, Me.buKopieren, Me.buNeuAnlegen, Me.buSpeichern, Me.SucheButton, Me.PVmoduleHinzufuegenButton, Me.PVmoduleKopierenButton, Me.lblBearbeiten, Me.labWarningNoName, Me.labWarningWerte, Me.labWarningZellen, Me.tbdiPMPP, Me.tbdiTempKoeffIMPP, Me.tbdiTempKoeffIsc, Me.tbdiIsc, Me.tbdiLaenge, Me.tbdiBreite, Me.tbdiETA, Me.PVmodulesollTextbox, Me.PVmoduleVormontiertTextbox, Me.ModuleMengeTextbox, Me.PVmoduleZellenTextbox, Me.PVmoduleSpannungTextbox, Me.TextBoxArtikelnummer, Me.TextBoxBezeichnungDeutsch, Me.TextBoxBezeichnungEnglisch, Me.TextBoxName, Me.TextBoxBezeichnung, Me.TextBox_TKIsc, Me.TextBox_TKImpp, Me.textBox_TK_UOC_stc, Me.textBox_TK_Umpp, Me.comboNumberCells, Me.ComboBoxZellenmaterial, Me.ComboBoxZellen, Me.ComboBox_Rahmentyp, Me.checkExcelDateien, Me.aufdachfaelig_Entscheidungsbox_Textbox, Me.PVmoduleKonfigurationTextbox, Me.PVmoduleIsTextbox, Me.PVmoduleWirkungsgradTextbox, Me.SollFluss, Me.dgvPVModule, Me.CtEUmpp, Me.CtETkUmpp, Me.CtEUoc, Me.CtETkUoc, Me.CtEImpp, Me.CtETkImpp, Me.CtEIsc, Me.CtETkIsc}
             Me.Controls.Add(ctrl)
         Next
+        ' Zellenmaterial und Zelltechnologie der Maske (getBenutzerPVModul liest den gewählten Wert): ihre Werte, vorgewählt "unbekannt".
+        Me.ComboBoxZellenmaterial.Items.AddRange([Enum].GetValues(GetType(Galnelio.Typ.Zellenmaterial)).Cast(Of Object)().ToArray())
+        Me.ComboBoxZellenmaterial.SelectedIndex = 0
+        Me.ComboBoxZellen.Items.AddRange([Enum].GetValues(GetType(Galnelio.Typ.Zellen)).Cast(Of Object)().ToArray())
+        Me.ComboBoxZellen.SelectedIndex = 0
     End Sub
 
 End Class

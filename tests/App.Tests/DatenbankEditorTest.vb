@@ -151,4 +151,43 @@ Public Class DatenbankEditorTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ein neues PV-Modul (400 W, 1722 x 1134 mm, Voc 37 V), auf der Seite "Bearbeiten" mit seinen Pflichtfeldern
+    ''' eingegeben und mit "Speichern" gesichert, geht über schreibePVModuleListeInBenutzerDatenbank an
+    ''' schreibeBenutzerModulListeInDB und steht nach reloadDatenbanken (wie beim nächsten Start) in getPVModulDatabase.
+    ''' </summary>
+    <Fact>
+    Public Sub NeuesPVModul_NachNeustartInDerDatenbank()
+        Dim l_Cache As FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim l_AltCache As Object = l_Cache.GetValue(Nothing)
+        Try
+            mitBenutzerdatenbank(Of Galnelio.Artikel.PVModul)(
+                Sub()
+                    Dim l_Nummer As String = Guid.NewGuid().ToString("N").Substring(0, 20)
+                    ' wie g_dlgMain_SetzeDatenbankenPVModule
+                    Dim l_Frm As New FrmPVModule(Nothing, "", ModPVscout.getBenuterPVModulDatabase(), New List(Of Galnelio.Artikel.PVModul), New Galnelio.Artikel.PVModul, Function(p_Text) p_Text)
+                    anmelden(l_Frm, "schreibePVModuleInBenutzerDatenbank", "schreibeBenutzerModulInDB")
+                    anmelden(l_Frm, "schreibePVModuleListeInBenutzerDatenbank", "schreibeBenutzerModulListeInDB")
+                    l_Frm.userRegisterkarten.setAktive("TAB_EDIT")
+                    l_Frm.tb_Artikelnummer.Text = l_Nummer
+                    l_Frm.tb_Hersteller.Text = "Hersteller W21"
+                    l_Frm.tb_Beschreibung_DE.Text = "Modul 400"
+                    For Each l_Wert As KeyValuePair(Of Galnelio.Controls.TextBoxDescValueUnitLanguage, String) In New Dictionary(Of Galnelio.Controls.TextBoxDescValueUnitLanguage, String) From {
+                            {l_Frm.tb_Pmpp, "400"}, {l_Frm.tb_Umpp, "31"}, {l_Frm.tb_Impp, "12.9"}, {l_Frm.tb_Uoc, "37"}, {l_Frm.tb_Isc, "13.6"},
+                            {l_Frm.tb_TKUoc, "-0.1"}, {l_Frm.tb_TKUmpp, "-0.11"}, {l_Frm.tb_UmaxSystem, "1000"},
+                            {l_Frm.tb_Laenge, "1722"}, {l_Frm.tb_Breite, "1134"}, {l_Frm.tb_Dicke, "30"}, {l_Frm.tb_Gewicht, "21"}}
+                        l_Wert.Key.Text = l_Wert.Value
+                    Next
+
+                    l_Frm.buSave.PerformClick()
+
+                    ModPVscout.reloadDatenbanken()
+                    Dim l_Modul As Galnelio.Artikel.PVModul = ModPVscout.getPVModulDatabase().Single(Function(p_Modul) p_Modul.Artikelnummer = l_Nummer)
+                    Assert.Equal(37D, l_Modul.Uoc_V)
+                End Sub)
+        Finally
+            l_Cache.SetValue(Nothing, l_AltCache)
+        End Try
+    End Sub
+
 End Class
