@@ -179,6 +179,8 @@ Public Class DatenbankEditorTest
                         l_Wert.Key.Text = l_Wert.Value
                     Next
 
+                    ' die Speichern-Schaltfläche steht auf der Seite "Bearbeiten"
+                    Assert.Same(l_Frm.pEdit, l_Frm.buSave.Parent)
                     l_Frm.buSave.PerformClick()
 
                     ModPVscout.reloadDatenbanken()
