@@ -192,4 +192,29 @@ Public Class DatenbankEditorTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Dasselbe Modul (gleicher Hersteller, gleiche Bezeichnung) ein zweites Mal gespeichert: getBenutzerPVModul meldet
+    ''' es als schon vorhanden (Nothing); die Benutzerdatenbank behält es einmal und bleibt beim nächsten Start lesbar.
+    ''' </summary>
+    <Fact>
+    Public Sub DoppeltesPVModul_WirdNichtNochmalGespeichert()
+        mitBenutzerdatenbank(Of Galnelio.Artikel.PVModul)(
+            Sub()
+                Dim l_Hersteller As String = "Hersteller " & Guid.NewGuid().ToString("N")
+                Dim l_Frm As New FrmPVModule(Nothing, "", ModPVscout.getBenuterPVModulDatabase(), New List(Of Galnelio.Artikel.PVModul), New Galnelio.Artikel.PVModul, Function(p_Text) p_Text)
+                anmelden(l_Frm, "schreibePVModuleInBenutzerDatenbank", "schreibeBenutzerModulInDB")
+                anmelden(l_Frm, "schreibePVModuleListeInBenutzerDatenbank", "schreibeBenutzerModulListeInDB")
+                l_Frm.tb_Hersteller.Text = l_Hersteller
+                l_Frm.tb_Beschreibung_DE.Text = "Modul 400"
+                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.tb_Pmpp, l_Frm.tb_Umpp, l_Frm.tb_Impp, l_Frm.tb_Uoc, l_Frm.tb_Isc, l_Frm.tb_TKUoc, l_Frm.tb_TKUmpp, l_Frm.tb_UmaxSystem, l_Frm.tb_Laenge, l_Frm.tb_Breite, l_Frm.tb_Dicke, l_Frm.tb_Gewicht}
+                    l_Feld.Text = "1"
+                Next
+
+                l_Frm.buSave.PerformClick()
+                l_Frm.buSave.PerformClick()
+
+                Assert.Single(ModPVscout.getBenuterPVModulDatabase(), Function(p_Modul) p_Modul.Hersteller = l_Hersteller)
+            End Sub)
+    End Sub
+
 End Class
