@@ -217,4 +217,28 @@ Public Class DatenbankEditorTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Ein leeres Pflichtfeld (Leerlaufspannung Uoc) weist "Speichern" im PV-Modul-Editor ab: checkPflichteingaben
+    ''' färbt das Feld rot, nichts geht an die Benutzerdatenbank.
+    ''' </summary>
+    <Fact>
+    Public Sub PVModulOhneUoc_WirdAbgewiesen()
+        mitBenutzerdatenbank(Of Galnelio.Artikel.PVModul)(
+            Sub()
+                Dim l_Frm As New FrmPVModule(Nothing, "", New List(Of Galnelio.Artikel.PVModul), New List(Of Galnelio.Artikel.PVModul), New Galnelio.Artikel.PVModul, Function(p_Text) p_Text)
+                Dim l_Geschrieben As Integer = 0
+                AddHandler l_Frm.schreibePVModuleListeInBenutzerDatenbank, Sub(p_Sender, p_Liste) l_Geschrieben += 1
+                AddHandler l_Frm.schreibePVModuleInBenutzerDatenbank, Sub(p_Sender, p_Modul) l_Geschrieben += 1
+                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.tb_Pmpp, l_Frm.tb_Umpp, l_Frm.tb_Impp, l_Frm.tb_Isc, l_Frm.tb_TKUoc, l_Frm.tb_TKUmpp, l_Frm.tb_UmaxSystem, l_Frm.tb_Laenge, l_Frm.tb_Breite, l_Frm.tb_Dicke, l_Frm.tb_Gewicht}
+                    l_Feld.Text = "1"
+                Next
+
+                l_Frm.buSave.PerformClick()
+
+                Assert.Equal(0, l_Geschrieben)
+                Assert.Equal(System.Drawing.Color.Red, l_Frm.tb_Uoc.BackColor)
+                Assert.Equal(System.Drawing.Color.White, l_Frm.tb_Umpp.BackColor)
+            End Sub)
+    End Sub
+
 End Class
