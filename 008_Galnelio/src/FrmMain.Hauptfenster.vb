@@ -237,8 +237,7 @@ Partial Public Class FrmMain
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
-        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: ein Eintrag der
-        ' Unternavigation sucht den Inhaltsbereich dort unter dem leeren Namen, und der
+        ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: der
         ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
         Me.navUserMainFrameUserContainer.Name = ""
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
@@ -254,7 +253,12 @@ Partial Public Class FrmMain
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
-        Me.Controls.Add(Me.navRegisterkarten)
+        ' Die Registerkarten bringen sich beim Zeichnen nach vorn (RegisterkartenScrollable.BringToFront): in einem
+        ' eigenen Panel, sonst dockt der Inhaltsbereich vor ihnen und liegt unter ihnen (Klicks kamen nicht an).
+        Dim panRegisterkarten As New Galnelio.Controls.Panel() With {.Dock = DockStyle.Top, .Height = Me.navRegisterkarten.Height}
+        Me.navRegisterkarten.Dock = DockStyle.Fill
+        panRegisterkarten.Controls.Add(Me.navRegisterkarten)
+        Me.Controls.Add(panRegisterkarten)
         Me.Controls.Add(Me.menuBarMI)
         Me.Controls.Add(Me.statusBarSI)
         Me.MainMenuStrip = Me.menuBarMI
