@@ -119,11 +119,14 @@ Public Class DatenbankEditorTest
         Dim l_AltProjekt As Projekt = ModPVscout.g_projekt
         Dim l_AltFirma As FirmenEinstellungen = ModPVscout.c_FirmenEinstellungen
         Dim l_AltTip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_AltSettings As Galnelio.Settings = ModPVscout.g_SettingsApplication
         Dim l_Navigation As FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim l_AltNavigation As Object = l_Navigation.GetValue(Nothing)
         Dim l_Gezeigt As New List(Of String)
         Try
             ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            ' the start reads the settings (EinstellungenEinlesen) before it builds the main window
+            If l_AltSettings Is Nothing Then ModPVscout.g_SettingsApplication = New Galnelio.Settings
             l_Navigation.SetValue(Nothing, Nothing)
             Assert.True(ModPVscout.HauptfensterAnlegen())
             Using l_Schliessen As New System.Windows.Forms.Timer With {.Interval = 200}
@@ -147,6 +150,7 @@ Public Class DatenbankEditorTest
             ModPVscout.g_projekt = l_AltProjekt
             ModPVscout.c_FirmenEinstellungen = l_AltFirma
             ModPVscout.g_infoTip = l_AltTip
+            ModPVscout.g_SettingsApplication = l_AltSettings
             l_Navigation.SetValue(Nothing, l_AltNavigation)
         End Try
     End Sub
