@@ -64,10 +64,9 @@ Module ModInfragisticsPdf
                         Return Nothing
                     End If
                 Else
-                    ' Without a dialog the name is the project file name, a language text and the
-                    ' format's enum name joined directly; no dot is added here, so the extension
-                    ' depends on those texts.
-                    filename = getProjektDateiName() & Sprache.getText("AUS_BERICHT") & format.ToString
+                    ' Without a dialog the name is the project file name and a language text, with the
+                    ' format's enum name as the extension.
+                    filename = getProjektDateiName() & Sprache.getText("AUS_BERICHT") & "." & format.ToString
                 End If
 
 

@@ -204,13 +204,13 @@ Partial Public Class Projekt : Implements IXmlSerializable
         ' KOMBINATIONEN 
         ''''''''
         If Not Me.m_kombination Is Nothing Then
-            Helper.XML.WriteStartElement(writer, "Kombination")
+            Helper.XML.WriteStartElement(writer, "DCSchaltPlanHauptBetriebsmittelListe")
             Me.m_kombination.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If
 
         If Not Me.m_kombinationListe Is Nothing Then
-            Helper.XML.WriteStartElement(writer, "KombinationListe")
+            Helper.XML.WriteStartElement(writer, "kombinationListe")
             Me.m_kombinationListe.WriteXml(writer)
             Helper.XML.WriteEndElement(writer)
         End If

@@ -156,10 +156,9 @@ Partial Public Class Projekt
 
     Public ReadOnly Property MarktintegrationsmodellBeruecksichtigen As Boolean
         Get
-            ' Reading Anwenderdaten here may load the user data file. Land and Kundengruppe must
-            ' not be Nothing, because Equals is called on them; the comparison is exact and
-            ' case-sensitive.
-            If Anwenderdaten.Land.Equals("DE") AndAlso Anwenderdaten.Kundengruppe.Equals("PLATZHALTER") Then
+            ' Reading Anwenderdaten here may load the user data file; without user data (none
+            ' entered yet) the model is not considered. The comparison is exact and case-sensitive.
+            If "DE".Equals(Anwenderdaten?.Land) AndAlso "PLATZHALTER".Equals(Anwenderdaten?.Kundengruppe) Then
                 'eigentlich gehört das auf eine andere Stelle, aber die wird nicht benutzt.. daher hier
                 Return True
             End If

@@ -62,6 +62,25 @@ Public Class ProjektdateiTest
     End Sub
 
     ''' <summary>
+    ''' Ein Projekt mit Auslegung (X20Test.vollesProjekt: ein Strang zu 12 Modulen), auch in der Liste
+    ''' zur Auswahl, wird gespeichert und geöffnet: die gewählte Auslegung und die Liste kommen zurück
+    ''' (Projekt.3 schrieb sie in der neuen Form unter den Namen, die Projekt.2 in der alten liest).
+    ''' </summary>
+    <Fact>
+    Public Sub ProjektMitAuslegungGespeichertUndGeoeffnet()
+        Dim l_Datei As String = neueDatei()
+        Dim l_Projekt As Projekt = X20Test.vollesProjekt(l_Datei)
+        l_Projekt.KombinationListe = l_Projekt.Kombination
+
+        speichere(l_Datei, l_Projekt)
+        Dim l_Gelesen As Projekt = oeffne(l_Datei)
+
+        Assert.Equal(12, l_Gelesen.SelectedAuslegung.IsReihenSeriell.Anzahl)
+        Assert.Equal(1, l_Gelesen.SelectedAuslegung.IsReihenParallel.Anzahl)
+        Assert.Equal(1, l_Gelesen.KombinationListe.Count)
+    End Sub
+
+    ''' <summary>
     ''' Eine abgeschnittene Projektdatei (komprimiertes XML, dessen Ende fehlt, wie ein
     ''' abgebrochenes Speichern sie hinterlässt) wird beim Öffnen mit der Meldung des
     ''' Serialisierers abgewiesen; das offene Projekt bleibt, wie es war.
