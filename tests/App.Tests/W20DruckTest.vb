@@ -10,7 +10,7 @@ Public Class W20DruckTest
 
     ''' <summary>
     ''' Zwei Teile gewählt, die Materialliste ohne und mit Preisen: je Teil eine Seite, die PDF-Datei
-    ''' (Projektdatei &amp; "AUS_BERICHT" &amp; "Pdf") hat zwei Seiten.
+    ''' (Projektdatei &amp; "AUS_BERICHT" &amp; ".Pdf") hat zwei Seiten.
     ''' </summary>
     <Fact>
     Public Sub ZweiTeileGewaehlt_PdfMitZweiSeiten()
