@@ -747,14 +747,25 @@ Partial Public Class RoofElemente
     Public Function PruefeModulPosition(ByVal p1 As Object, ByVal p2 As Object, ByVal p_Modul As Controls.PVModul, ByVal p_SperrRegion As Region, ByVal p_GueltigeRegion As Region) As Boolean
         ' Die Flaechen sind in mm (GetRegionValidReal), wie die Lage des Moduls in LocationInMM.
         Dim modul_mm As New Rectangle(p_Modul.locationInMM, Size.Round(p_Modul.sizeInMM))
+        ' Geprueft wird in cm: Mono's GDI+ rastert Flaechen aus Pfaden mit einem Bit je Einheit in
+        ' hoechstens 262144 Bytes, ein Dach von 8 m x 5 m in mm waere zu gross (OutOfMemory).
+        Dim inCm As New System.Drawing.Drawing2D.Matrix()
+        inCm.Scale(0.1F, 0.1F)
+        Dim modul_cm As New Region(modul_mm)
+        modul_cm.Transform(inCm)
         If p_SperrRegion IsNot Nothing Then
             Dim gesperrt As Region = p_SperrRegion.Clone()
-            gesperrt.Intersect(modul_mm)
+            gesperrt.Transform(inCm)
+            gesperrt.Intersect(modul_cm)
             Using grafik As Graphics = Me.CreateGraphics()
                 If Not gesperrt.IsEmpty(grafik) Then Return False
             End Using
         End If
-        If p_GueltigeRegion IsNot Nothing AndAlso Not Me.IsRegionInRegion(New Region(modul_mm), p_GueltigeRegion) Then Return False
+        If p_GueltigeRegion IsNot Nothing Then
+            Dim gueltig_cm As Region = p_GueltigeRegion.Clone()
+            gueltig_cm.Transform(inCm)
+            If Not Me.IsRegionInRegion(modul_cm, gueltig_cm) Then Return False
+        End If
         Return Not Me.HasModulOn(modul_mm)
     End Function
 
@@ -2073,6 +2084,7 @@ Partial Public Class RoofElemente
             Next
             Me.InitRoof(punkte_cm.ToArray(), True, True)
             Me.Origin_cm = New PointF(0, hoechstesY_mm / 10.0F)
+            parentRoof.SizeInCM = New Size(roof_width_cm, roof_height_cm)
         End If
 
         Me.LeseDachkonstruktionEin(p_DatenDachzeichnung)

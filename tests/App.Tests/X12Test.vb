@@ -69,4 +69,45 @@ Public Class X12Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein Modulfeld nach Dimension ab einem Startpunkt, wie die Modulfeld-Maske es setzt
+    ''' (UserModulfeld.AddModulfeldNachDimension: AktivesElement.AddModulAb am Ursprung links unten,
+    ''' Abstand 0), mit dem mitgelieferten
+    ''' 400-W-Modul (Datenbank_PVModul.dat, 1134 x 1722 mm hochkant, ohne Gestellsystem ohne Abstand)
+    ''' auf einem Dach von 8 m x 5 m: 5 nebeneinander brauchen 5 x 1134 = 5670 mm der 8000 mm, 2
+    ''' übereinander 2 x 1722 = 3444 mm der 5000 mm: alle 10 passen. (Unter Mono scheiterte das an
+    ''' einem Dach dieser Größe: die Prüfung in mm überschritt die Flächengrenze von GDI+.)
+    ''' </summary>
+    <Fact>
+    Public Sub Modulfeld_5x2_AufDach8x5m_MitDemMitgeliefertenModul()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Dim modul400 As Galnelio.Artikel.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                seite.Roof1.UpdateModul(modul400, False)
+
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Dachzeichnung.AktivesElement
+                dach.AddModulAb(0 + dach.Origin_cm.X, dach.Origin_cm.Y - 0, 5, 2, True, -1, False)
+
+                Assert.Equal(10, seite.Roof1.RoofElemente1.ListePVModule.Count)
+            End Using
+        End Using
+    End Sub
+
 End Class
