@@ -1900,7 +1900,7 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property BackgroundImageVirtuellPVModul As Object
+    Public Property BackgroundImageVirtuellPVModul As Object = New Bitmap(1, 1)
 
     ''' <summary>Die Hintergrundebene (PictureBoxHintergrund).</summary>
     Public ReadOnly Property BackgroundPicture As PictureBox
@@ -1968,9 +1968,9 @@ Partial Public Class RoofElemente
     Public Sub MoveSelectedStructure(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Property PictureBoxDrehung As PictureBox
+    Public Property PictureBoxDrehung As PictureBox = New PictureBox With {.Image = New Bitmap(1, 1)}
 
-    Public Property PictureBoxGenerator As PictureBox
+    Public Property PictureBoxGenerator As PictureBox = New PictureBox With {.Image = New Bitmap(1, 1)}
 
     Public Sub PlaceModulAt(ByVal p1 As Object)
     End Sub
