@@ -276,9 +276,6 @@ Module ModDatenbankSelraRio
         getZuordnungStuetze.Add("Trina 325",
                           "386942")
 
-        getZuordnungStuetze.Add("Trina 300",
-                          "387088")
-
     End Function
 
 #End Region

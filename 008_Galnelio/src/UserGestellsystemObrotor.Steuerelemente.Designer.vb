@@ -63,9 +63,9 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents TextBoxVorgabeLL As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 
     ''' <summary>Die Form, in der die Oberfläche steht (FrmGestellsystem).</summary>
-    Private ReadOnly Property Elternform As Object
+    Private ReadOnly Property Elternform As FrmGestellsystem
         Get
-            Return Me.ParentForm
+            Return CType(Me.ParentForm, FrmGestellsystem)
         End Get
     End Property
     Friend WithEvents CheckBoxAlleModultypenverwenden As New Galnelio.Controls.CheckBoxLanguage

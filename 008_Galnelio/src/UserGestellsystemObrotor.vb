@@ -149,17 +149,17 @@ Partial Public Class UserGestellsystemObrotor
             Try
 
                 If Not ModPVscout.getAktuellesDach() Is Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem IsNot Nothing AndAlso ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad > 1 Then
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
+                    Me.Elternform.numSonnenEinfallwinkel_grad.Value = ModPVscout.getAktuellesDach().Gestellsystem.NeigungWinkel_Grad
                 Else
-                    Me.Elternform.napNeigungswinkel.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
+                    Me.Elternform.numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 End If
 
             Catch ex As Exception
-                Me.Elternform.napNeigungswinkel.Value = "unbekannt"
+                Me.Elternform.numSonnenEinfallwinkel_grad.Value = "unbekannt"
             End Try
 
         Else
-            Me.Elternform.napNeigungswinkel.Value = gestell.SonnenEinfallwinkel_grad
+            Me.Elternform.numSonnenEinfallwinkel_grad.Value = gestell.SonnenEinfallwinkel_grad
         End If
 
         If ModPVscout.ExpertenModus Then
@@ -237,6 +237,8 @@ Partial Public Class UserGestellsystemObrotor
                 PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST,
                 PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF, PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF})
         End If
+        ' die Aufstellwinkel des Mach1 (10° und 15°, wie Mach1SuedAufstaenderung sie unterscheidet)
+        If Me.cbxAufstellwinkel.Items.Count = 0 Then Me.cbxAufstellwinkel.Items.AddRange(New Object() {10D, 15D})
         Me.napReihenanzahl.Maximum = p_MaxReihen
     End Sub
 
