@@ -1,16 +1,27 @@
+Imports System.Collections
 Imports System.Reflection
 Imports Galnelio.Auslegung
 Imports Xunit
 
 ''' <summary>
-''' Die Auslegung, wie das Hauptfenster sie startet (Planen: Berechnung starten, ModPVscout.38
-''' g_dlgMain_eventUserFilterWechselrichterStartBerechnungDerKominationen, Hintergrundprozess
-''' ModPVscout.44 auslegungsBackgroundWorker_DoWork), für ein Projekt mit einem Dach, auf dem 20
-''' Module eines Typs liegen, mit der mitgelieferten Wechselrichterdatenbank.
+''' Die Auslegung, wie der Anwender sie startet: Planen > WR Anpassung (UserFilterWechselrichter, die
+''' mitgelieferten Wechselrichter angehakt), Knopf Start, über das Hauptfenster an ModPVscout.38
+''' (g_dlgMain_eventUserFilterWechselrichterStartBerechnungDerKominationen) und den Hintergrundprozess
+''' (ModPVscout.44 auslegungsBackgroundWorker_DoWork), für ein Projekt mit einem Dach, auf dem 20
+''' Module zu 400 W liegen. Die fünf Kombinationen rechnet WechselrichterAuslegungTest von Hand nach.
 ''' </summary>
 Public Class X17Test
 
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
+
+    Private Shared Function finde(Of T As System.Windows.Forms.Control)(ByVal p_Control As System.Windows.Forms.Control) As T
+        For Each c As System.Windows.Forms.Control In p_Control.Controls
+            If TypeOf c Is T Then Return CType(c, T)
+            Dim gefunden As T = finde(Of T)(c)
+            If gefunden IsNot Nothing Then Return gefunden
+        Next
+        Return Nothing
+    End Function
 
     <Fact>
     Public Sub Auslegung_fuer_ein_Dach_mit_20_Modulen()
@@ -58,8 +69,19 @@ Public Class X17Test
                 Using hauptfenster As New FrmMain()
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
-                    Dim liste As List(Of Global.PVscout.Artikel.Wechselrichter) = ModPVscout.getWechselrichterDatabase()
-                    GetType(ModPVscout).GetMethod("g_dlgMain_eventUserFilterWechselrichterStartBerechnungDerKominationen", c_Flags).Invoke(Nothing, New Object() {Nothing, liste})
+                    hauptfenster.ShowUserCtrl("AuslegungAlternativenWR", False)
+                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
+                    ' setAktiv füllt die Liste so, liest aber vorher den Standort des Projekts, den ein
+                    ' neues Projekt ohne mitgelieferte Standorte nicht hat
+                    GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("setWechselrichterListe", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(seite, New Object() {ModPVscout.getWechselrichterDatabase().ToArray()})
+                    Dim wrListe As IEnumerable = CType(GetType(GUI.Auslegung.UserFilterWechselrichter).GetField("m_ListeWR", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), IEnumerable)
+                    Dim anzahl As Integer = 0
+                    For Each item As System.Windows.Forms.ListViewItem In wrListe
+                        If item.Checked Then anzahl += 1
+                    Next
+                    Assert.Equal(3, anzahl)
+                    Dim knopf As Object = GetType(GUI.Auslegung.UserFilterWechselrichter).GetProperty("buAuslegungStarten", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(seite)
+                    GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("buAuslegungStarten_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite, New Object() {knopf, EventArgs.Empty})
                     Dim worker As System.ComponentModel.BackgroundWorker = CType(arbeiter.GetValue(Nothing), System.ComponentModel.BackgroundWorker)
                     Dim ende As Date = Date.Now.AddSeconds(60)
                     Do While worker.IsBusy AndAlso Date.Now < ende

@@ -83,7 +83,7 @@ Partial Public Class UserFilterWechselrichter
         If m_ListeWR Is Nothing Then Return lstWr
         For Each item As ListViewItem In m_ListeWR
             If item.Checked Then
-                lstWr.Add(item.Tag.Wechselrichter)
+                lstWr.Add(CType(item.Tag, Wechselrichter))
             End If
         Next
         Return lstWr

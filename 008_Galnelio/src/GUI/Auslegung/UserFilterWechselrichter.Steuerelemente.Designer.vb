@@ -186,6 +186,7 @@ Partial Class UserFilterWechselrichter
         Me.labAnzahlWechselrichterFuerAuslegung.Name = "labAnzahlWechselrichterFuerAuslegung"
         Me.buAuslegungStarten = New Galnelio.Controls.ButtonLanguage()
         Me.buAuslegungStarten.Name = "buAuslegungStarten"
+        Me.buAuslegungStarten.Text = "<Start>"
         Me.buAuslegungsgrenzenBearbeiten = New Galnelio.Controls.ButtonLanguage()
         Me.buAuslegungsgrenzenBearbeiten.Name = "buAuslegungsgrenzenBearbeiten"
         Me.lvHersteller = New Galnelio.Controls.ListView()

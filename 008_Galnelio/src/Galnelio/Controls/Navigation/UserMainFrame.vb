@@ -164,6 +164,7 @@ Partial Public Class UserMainFrame
             Me.Controls.Add(UserFilterWechselrichter1)
             UserFilterWechselrichter1.AutoScrollMargin = New Size(0, 50)
             Me.add("UserFilterWechselrichter1", UserFilterWechselrichter1)
+            p_frmMain.addHandlers(UserFilterWechselrichter1)
 
             UserWirtschaftlichkeitsFinanzierung1 = New GUI.Service.UserWirtschaftlichkeitsFinanzierung
             setzeStandardWerte(UserWirtschaftlichkeitsFinanzierung1, "userWirtschaftlichkeitsFinanzierung1")
