@@ -105,6 +105,7 @@ Partial Public Class FrmMain
         Me.mIEinstellungenSepLanguage = New System.Windows.Forms.ToolStripSeparator()
         Me.mIEinstellungenLanguage = New Galnelio.Controls.Menue.ToolStripMenuItemLanguageEntry()
         Me.mIEinstellungenLanguage.Name = "mIEinstellungenLanguage"
+        Me.mIEinstellungenLanguage.TextKey = "mIEinstellungenLanguage"
         AddHandler Me.mIEinstellungenLanguage.LanguageChanged, AddressOf LanguageChanged
 
         Me.mIHilfe = neuerHauptmenuePunkt("mIHilfe")

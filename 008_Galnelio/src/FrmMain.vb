@@ -1360,8 +1360,11 @@ Partial Public Class FrmMain
         '
         'FrmMain
         '
+        Me.ClientSize = New System.Drawing.Size(884, 650)
         Me.ControlBox = False
+        Me.MinimumSize = New System.Drawing.Size(890, 650)
         Me.Name = "FrmMain"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         Me.Text = "Galnelio"
         Me.menuStrip.ResumeLayout(False)
         Me.menuStrip.PerformLayout()

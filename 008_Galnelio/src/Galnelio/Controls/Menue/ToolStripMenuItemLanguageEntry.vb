@@ -133,6 +133,8 @@ Partial Public Class ToolStripMenuItemLanguageEntry
         Public Sub New(ByVal p_ParentMenu As ToolStripMenuItemLanguageEntry, ByVal p_CultureInfo As Global.System.Globalization.CultureInfo)
             Me.ParentMenu = p_ParentMenu
             Me.CultureInfo = p_CultureInfo
+            ' Mono misst die Breite am gespeicherten Text, nicht an der Text-Eigenschaft.
+            MyBase.Text = Me.Text
             AddHandler Me.Click, AddressOf MenuItemLanguage_Click
         End Sub
 
