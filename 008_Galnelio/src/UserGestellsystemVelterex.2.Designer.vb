@@ -38,7 +38,7 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents comboWinkeltyp As Galnelio.Controls.ComboBox
     Friend WithEvents labInfoSchienenVerfuegbarkeit As Galnelio.Controls.LabelLanguage
     Friend WithEvents lblTypSchieneKlemme As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboTypSchieneKlemme As Galnelio.Controls.ComboBox
+    Friend WithEvents comboTypSchieneKlemme As New Galnelio.Controls.ComboBox
     Friend WithEvents cbReduzierteWindberechnung As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents labStahlQualitaetZugfestigkeit As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents lblDichtung As Galnelio.Controls.LabelLanguage

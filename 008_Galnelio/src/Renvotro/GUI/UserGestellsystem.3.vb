@@ -114,7 +114,7 @@ Namespace Renvotro.GUI
 
             '-----------------------------------------------------------------------
             'Gestellsystem physikalisch erstellen und Werte übergeben
-            If CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG) Then
+            If comboGestellsystemTyp.SelectedItem Is Nothing OrElse CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_EINLAGIG) Then
                 ' Roof-parallel types pass fixed values equal to the defaults declared above.
                 ' Spacing, ballast and edge fields on the form have no effect for them.
                 housing.initialisiere(Renvotro.Typ.Gestellsystem.EINLAGIG, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, gebaeudehoehe_m, dataDachzeichnung.Dachneigung, haken, schraubenartikel, kGestell, schienentyp, profiltyp, anstellwinkel, pV1LageDaecherN, klemmenartikel, True, 50.0, 1.0, 0.75, 0.9, False, False, 1.0, 25.0, 25.0, False, 1.0, 1.0, 1.0, 1.0, 1.0, 1.0)

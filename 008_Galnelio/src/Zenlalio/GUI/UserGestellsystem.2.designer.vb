@@ -12,7 +12,7 @@ Partial Class UserGestellsystem
     Friend WithEvents labGestellsystemTyp As Galnelio.Controls.LabelLanguage
     Friend WithEvents comboGestellsystemTyp As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents pbGestellsystem As System.Windows.Forms.PictureBox
-    Friend WithEvents lblAnmerkungText As Galnelio.Controls.LabelLanguage
+    Friend WithEvents lblAnmerkungText As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblAnmerkung As Galnelio.Controls.LabelLanguage
     Friend WithEvents comboDachhaken As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents labBefestigungsmittel As Galnelio.Controls.LabelLanguage

@@ -149,10 +149,10 @@ Partial Public Class UserGestellsystemAuslastung
         Dim m_Gestellsystem As New PVscout.BaseGestellsystem.elmenia()
 
         ' Item1 is the ground snow load and Item2 the wind load, both in kN per m².
-        Dim lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(CType(Me.ParentForm, FrmGestellsystem).Projekt, m_DatenDachzeichnung)
+        Dim lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(Me.Parent.Projekt, m_DatenDachzeichnung)
         Dim m_WindLasten As Decimal = lasten.Item2 '' here: in kN pro m²
         Dim m_SchneeLasten As Decimal = lasten.Item1   '' here: in kN pro m²
-        Dim m_Modul As Galnelio.Artikel.PVModul = CType(Me.ParentForm, FrmGestellsystem).PVModul
+        Dim m_Modul As Galnelio.Artikel.PVModul = Me.Parent.PVModul
         Dim m_Gebaeudehoehe As Decimal = CDec(m_DatenDachzeichnung.Gebaeudehoehe)
 
         Return m_Gestellsystem
@@ -160,7 +160,7 @@ Partial Public Class UserGestellsystemAuslastung
 
     ''' <summary>
     ''' Shadows hides the inherited Parent so the interface can use the typed form; this is a stored
-    ''' field and not the control's real container, which the loads step reads through ParentForm.
+    ''' field and not the control's real container; the frame sets it before it asks for the system.
     ''' </summary>
     Public Shadows Property Parent As FrmGestellsystem Implements IUserGestellsystemTyp.Parent
         Get

@@ -1,0 +1,63 @@
+Imports Xunit
+
+''' <summary>
+''' Hersteller, die der Auswahlrahmen (FrmGestellsystem) anbietet, im Rahmen gewählt wie sein
+''' Auswahl-Handler es tut (comboGestellsystemHersteller_SelectedIndexChanged): ihr Bildschirm baut
+''' ihr System, und dessen Modulfelder legen die Schienen.
+''' Rechnung wie GestellsystemHerstellerTest: 4 Module Kante an Kante sind 4 Felder, je 2 Schienen.
+''' </summary>
+Public Class X14HerstellerTest
+
+    ''' <summary>Wählt den Hersteller vom Typ T im Rahmen für ein Ziegel-Satteldach 30° und legt sein System.</summary>
+    Private Shared Function WaehleUndLege(Of T As PVscout.Dachzeichnung.BaseGestellsystem)() As Integer
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+            dach.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            dach.DachNeigung_grad = 30
+            dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(dach)
+            ModPVscout.setzeSelektiertesDachID(dach.ID)
+            Dim gewaehlt As PVscout.Dachzeichnung.BaseGestellsystem
+            Using dialog As New FrmGestellsystem()
+                dialog.Dachart = dach.Dachart
+                dialog.PVModul = dach.PVModul
+                dialog.Projekt = ModPVscout.g_projekt
+                dialog.setAktiv()
+                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
+                gewaehlt = Assert.IsType(Of T)(dialog.Gestellsystem)
+            End Using
+            Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+            Return GestellsystemHerstellerTest.Lege(gewaehlt, bedarf).Count
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub elmenia_im_Rahmen_gewaehlt_legt_Schienen()
+        Assert.Equal(8, WaehleUndLege(Of PVscout.BaseGestellsystem.elmenia)())
+    End Sub
+
+    <Fact>
+    Public Sub Renvotro_im_Rahmen_gewaehlt_legt_Schienen()
+        Assert.Equal(8, WaehleUndLege(Of PVscout.BaseGestellsystem.Renvotro)())
+    End Sub
+
+    <Fact>
+    Public Sub Zenlalio_im_Rahmen_gewaehlt_legt_Schienen()
+        Assert.Equal(8, WaehleUndLege(Of PVscout.BaseGestellsystem.Zenlalio)())
+    End Sub
+
+    <Fact>
+    Public Sub Velterex_im_Rahmen_gewaehlt_legt_Schienen()
+        Assert.Equal(8, WaehleUndLege(Of PVscout.BaseGestellsystem.Velterex)())
+    End Sub
+
+End Class
