@@ -7,7 +7,7 @@ Partial Class UserGestellsystemVelterex
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
 
-    Friend WithEvents comboBefestigungsmittel As Galnelio.Controls.ComboBox
+    Friend WithEvents comboBefestigungsmittel As New Galnelio.Controls.ComboBox
     Friend WithEvents p_GKVerfeinerung As Galnelio.Controls.Panel
     Friend WithEvents lblE As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents p_Hindernisse As Galnelio.Controls.Panel
@@ -33,16 +33,16 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents labInfo As Galnelio.Controls.LabelLanguage
     Friend WithEvents labInfoSchnellauslegungKreuzschiene As Galnelio.Controls.LabelLanguage
     Friend WithEvents lblMaterialUK As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboMaterialUK As Galnelio.Controls.ComboBox
+    Friend WithEvents comboMaterialUK As New Galnelio.Controls.ComboBox
     Friend WithEvents lblWinkeltyp As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboWinkeltyp As Galnelio.Controls.ComboBox
-    Friend WithEvents labInfoSchienenVerfuegbarkeit As Galnelio.Controls.LabelLanguage
+    Friend WithEvents comboWinkeltyp As New Galnelio.Controls.ComboBox
+    Friend WithEvents labInfoSchienenVerfuegbarkeit As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblTypSchieneKlemme As Galnelio.Controls.LabelLanguage
     Friend WithEvents comboTypSchieneKlemme As New Galnelio.Controls.ComboBox
-    Friend WithEvents cbReduzierteWindberechnung As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents cbReduzierteWindberechnung As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents labStahlQualitaetZugfestigkeit As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents lblDichtung As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboDichtung As Galnelio.Controls.ComboBox
+    Friend WithEvents comboDichtung As New Galnelio.Controls.ComboBox
     Friend WithEvents labUnterkonstruktionsDicke As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents labHochsickenHoch As Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

@@ -227,8 +227,11 @@ Partial Public Class UserGestellsystemAuslastung
     ' Aus den Aufrufern: das elmenia-System, dessen Belegungen der Bildschirm anbietet.
     Private mMarGestell As New PVscout.BaseGestellsystem.elmenia()
 
-    ' Füllt die Dacheindeckungen in die Auswahl und wählt die des Dachs.
+    ' Füllt die Dacheindeckungen in die Auswahl und wählt die des Dachs; dazu die Systeme, die
+    ' elmenia für Dachart und Eindeckung führt (der Aufrufer wählt danach eines davon).
     Private Sub fuelleDacheindeckungen(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Object)
+        Me.cbGestellsystem.Items.Clear()
+        Me.cbGestellsystem.Items.AddRange(PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.elmenia, p_Dachart, CType(p_Dacheindeckung, Galnelio.Typ.Dacheindeckung)).ToArray())
         Me.cbUntergestell.Items.Clear()
         If p_Dacheindeckung IsNot Nothing Then
             Me.cbUntergestell.Items.Add(p_Dacheindeckung)
