@@ -176,6 +176,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub navRegisterkarten_SelectedIDChangedRegisterkarten(ByVal sender As Object, ByVal selectedText As System.String)
+        Me.ZeigeBereichVonRegisterkarteAus(Me.navUserSubNavContainer, selectedText, False)
     End Sub
 
     Private Sub doHistoryNext_UserSubNavHistory(ByVal sender As System.Windows.Forms.Control)

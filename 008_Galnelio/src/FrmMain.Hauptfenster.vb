@@ -227,6 +227,7 @@ Partial Public Class FrmMain
         AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseEnter, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseEnter
         AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseLeave, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseLeave
         AddHandler Me.navUserSubNavContainer.eventSetVisibleScrollSubNav, AddressOf navUserSubNavContainer_eventSetVisibleScrollSubNav
+        AddHandler Me.navRegisterkarten.SelectedIndexChangedRegister, AddressOf navRegisterkarten_SelectedIDChangedRegisterkarten
         Me.navUserHelpFrameUserContainer = New Galnelio.Controls.Navigation.UserHelpFrame()
         Me.navUserHelpFrameUserContainer.Name = "navUserHelpFrameUserContainer"
         Me.navUserHelpFrameUserContainer.Dock = DockStyle.Right

@@ -89,4 +89,28 @@ Public Class NavigationTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein Klick auf die Registerkarte "Erzeugeranpassung" (die Karte meldet ihre Wahl, wie
+    ''' Registerkarten.OnMouseClick sie meldet): die Unternavigation zeigt die Gruppe dieser Karte und
+    ''' nur sie (vorher hörte niemand auf die Karte, und alle Gruppen lagen übereinander).
+    ''' </summary>
+    <Fact>
+    Public Sub Registerkarte_zeigt_ihre_Unternavigation()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Show()
+                hauptfenster.Size = New System.Drawing.Size(1270, 1000)
+
+                hauptfenster.navRegisterkarten.Tabs.setAktive("PVGenerator")
+                System.Windows.Forms.Application.DoEvents()
+
+                Assert.Equal("PVGenerator", hauptfenster.navUserSubNavContainer.SelectedGroup.Name)
+                Assert.Equal({"PVGenerator"}, hauptfenster.navUserSubNavContainer.UserSubNavItemGroups.Where(Function(g) g.Visible).Select(Function(g) g.Name).ToArray())
+            End Using
+        End Using
+    End Sub
+
 End Class
