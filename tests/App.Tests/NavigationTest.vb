@@ -92,7 +92,8 @@ Public Class NavigationTest
     ''' <summary>
     ''' Ein Klick auf die Registerkarte "Erzeugeranpassung" (die Karte meldet ihre Wahl, wie
     ''' Registerkarten.OnMouseClick sie meldet): die Unternavigation zeigt die Gruppe dieser Karte und
-    ''' nur sie (vorher hörte niemand auf die Karte, und alle Gruppen lagen übereinander).
+    ''' nur sie (vorher hörte niemand auf die Karte, und alle Gruppen lagen übereinander), mit ihren
+    ''' Schritten im sichtbaren Bereich.
     ''' </summary>
     <Fact>
     Public Sub Registerkarte_zeigt_ihre_Unternavigation()
@@ -109,6 +110,10 @@ Public Class NavigationTest
 
                 Assert.Equal("PVGenerator", hauptfenster.navUserSubNavContainer.SelectedGroup.Name)
                 Assert.Equal({"PVGenerator"}, hauptfenster.navUserSubNavContainer.UserSubNavItemGroups.Where(Function(g) g.Visible).Select(Function(g) g.Name).ToArray())
+                ' its step "Spitzenleistung" stands inside the bar where it can be clicked (it was placed by its unsized
+                ' height of 150 px before it took its size: half of the 150 px bar / 2 - 150 / 2 = -38, above the bar)
+                Dim schritt = hauptfenster.navUserSubNavContainer.SelectedGroup.ItemList.Single(Function(i) i.userControlName = "PVGenerator")
+                Assert.InRange(schritt.Top, 0, hauptfenster.navUserSubNavContainer.Height - schritt.Height)
             End Using
         End Using
     End Sub

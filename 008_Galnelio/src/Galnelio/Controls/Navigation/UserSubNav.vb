@@ -143,10 +143,11 @@ Public Class UserSubNav
             Me.ClientSize = New Size((Me.Parent.Parent.Width) + (Me.Location.X * (-1)), p_size.Height)
         End If
         m_SelectedGroup.Size = Me.ClientSize
-        m_SelectedGroup.DoUpdate()
+        ' The items take their size in their own paint (doUpdate); the group places them by it.
         For Each usni As UserSubNavItem In m_SelectedGroup.ItemList
             usni.doUpdate()
         Next
+        m_SelectedGroup.DoUpdate()
     End Sub
 
     ''' <summary>
