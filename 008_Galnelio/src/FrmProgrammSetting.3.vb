@@ -159,9 +159,8 @@ Partial Public Class FrmProgrammSetting
 
         Me.userStandortAuswahl.DonotRaiseLieferantChanged = False
         ' Runs after the picker has been filled, so the ID comes from the site and supplier now
-        ' selected. Both combos need a selection of type ComboBoxItemListe and Lieferant, and the
-        ' delegate must already be assigned.
-        Me.m_StandortKompletteID = CStr(m_ermitteleStandortKompletteID.Invoke(DirectCast(Me.userStandortAuswahl.comboOrt.SelectedItem, ComboBoxItemListe).ID, DirectCast(Me.userStandortAuswahl.comboLieferant.SelectedItem, Lieferant)))
+        ' selected. With no location list no town is selected and the ID is left unset.
+        If Me.userStandortAuswahl.comboOrt.SelectedItem IsNot Nothing Then Me.m_StandortKompletteID = CStr(m_ermitteleStandortKompletteID.Invoke(DirectCast(Me.userStandortAuswahl.comboOrt.SelectedItem, ComboBoxItemListe).ID, DirectCast(Me.userStandortAuswahl.comboLieferant.SelectedItem, Lieferant)))
 
         Me.userStandortAuswahl.KontinentVisible = True
         Me.userStandortAuswahl.LandVisible = True

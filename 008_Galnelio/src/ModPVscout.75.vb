@@ -636,6 +636,7 @@ Module ModPVscout
         Add_eventCADExportStart(p_frmMain, New FrmMain.eventCADExportStartEventHandler(AddressOf CADExportStart))
         AddChangelogOeffnen(p_frmMain, New FrmMain.ChangelogOeffnenEventHandler(AddressOf g_dlgMain_mIHilfeChangelogOeffnen))
         AddSetzeProxyServer(p_frmMain, New FrmMain.SetzeProxyServerEventHandler(AddressOf g_dlgMain_StartSetzeProxyServer))
+        AddHandler p_frmMain.zeigeProgrammEinstellungenAn, Sub(p_Sender, p_E) zeigeProgrammEinstellungenAn(p_Sender, p_E)
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
         Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
         AddStandortChanged(p_frmMain, New FrmMain.StandortChangedEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))

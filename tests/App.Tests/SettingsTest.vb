@@ -34,4 +34,27 @@ Public Class SettingsTest
         Assert.IsType(Of Galnelio.Verschattung.Sonnenstandsalgorithmus.SUNAE)(gelesen.VerschattungSonnenstandsalgorithmus)
     End Sub
 
+    ''' <summary>
+    ''' Einstellungen > Programm ohne Standortliste: der Dialog, angelegt und gefüllt wie
+    ''' ModPVscout.zeigeProgrammEinstellungenAn es tut (init schreibt auch die leere Standortauswahl),
+    ''' gibt beim OK (readApplicationSettings) den gezeigten Datenbankpfad an die Einstellungen.
+    ''' </summary>
+    <Fact>
+    Public Sub Programmeinstellungen_ohneStandortliste_gespeichert()
+        Dim l_Vorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings()
+            Using l_Dlg As New FrmProgrammSetting(Nothing, "")
+                l_Dlg.init(ModPVscout.g_SettingsApplication, AddressOf ModPVscout.ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten, ModPVscout.getLieferantenVonEinerKonplettenID(ModPVscout.g_SettingsApplication.DefaultStandortID), New Galnelio.PVGenerator.FilterWechselrichterListe(), New Galnelio.PVGenerator.FilterPVModulListe(), "")
+                l_Dlg.tbPfadDB.Text = "/tmp/zentral"
+                l_Dlg.readApplicationSettings(ModPVscout.g_SettingsApplication)
+            End Using
+            Assert.Equal("/tmp/zentral", ModPVscout.g_SettingsApplication.PathToCentralDB)
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_SettingsApplication = l_Vorher
+        End Try
+    End Sub
+
 End Class
