@@ -105,6 +105,7 @@ Partial Public Class FrmMain
         Me.mIEinstellungenSepLanguage = New System.Windows.Forms.ToolStripSeparator()
         Me.mIEinstellungenLanguage = New Galnelio.Controls.Menue.ToolStripMenuItemLanguageEntry()
         Me.mIEinstellungenLanguage.Name = "mIEinstellungenLanguage"
+        Me.mIEinstellungenLanguage.TextKey = "mIEinstellungenLanguage"
         AddHandler Me.mIEinstellungenLanguage.LanguageChanged, AddressOf LanguageChanged
 
         Me.mIHilfe = neuerHauptmenuePunkt("mIHilfe")
@@ -227,6 +228,7 @@ Partial Public Class FrmMain
         AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseEnter, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseEnter
         AddHandler Me.picScrollerNachRechtsNavUserSubNavContainer.MouseLeave, AddressOf picScrollerNachRechtsNavUserSubNavContainer_MouseLeave
         AddHandler Me.navUserSubNavContainer.eventSetVisibleScrollSubNav, AddressOf navUserSubNavContainer_eventSetVisibleScrollSubNav
+        AddHandler Me.navRegisterkarten.SelectedIndexChangedRegister, AddressOf navRegisterkarten_SelectedIDChangedRegisterkarten
         Me.navUserHelpFrameUserContainer = New Galnelio.Controls.Navigation.UserHelpFrame()
         Me.navUserHelpFrameUserContainer.Name = "navUserHelpFrameUserContainer"
         Me.navUserHelpFrameUserContainer.Dock = DockStyle.Right
