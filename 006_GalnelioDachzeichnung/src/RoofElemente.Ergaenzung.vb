@@ -1200,7 +1200,7 @@ Partial Public Class RoofElemente
     ''' <summary>Bildebene Zeichenebene, bei Bedarf angelegt.</summary>
     Public Property Zeichenebene As Bildebene
         Get
-            If m_Zeichenebene Is Nothing Then m_Zeichenebene = New Bildebene(Me)
+            If m_Zeichenebene Is Nothing Then m_Zeichenebene = New Bildebene(Me) : Me.Controls.Add(m_Zeichenebene) : m_Zeichenebene.BringToFront()
             Return m_Zeichenebene
         End Get
         Set(ByVal value As Bildebene)
@@ -2519,7 +2519,8 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub UpdateScreen(ByVal p_Dach As UserRoofComplete)
-        Me.Refresh()
+        If Me.Hintergrundebene.Image IsNot Nothing Then Me.Zeichenebene.Groesse = Me.Hintergrundebene.Image.Size
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Sub AktualisiereRegionen()

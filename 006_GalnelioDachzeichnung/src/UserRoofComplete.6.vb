@@ -207,6 +207,7 @@ Partial Public Class UserRoofComplete
 		regionElement.Dispose()
 		regionFill.Dispose()
 		graph = Nothing
+		CType(RoofElemente1, RoofElemente).UpdateScreen(Me)
 
 		Try
 			DrawCoordinate(False)
