@@ -122,9 +122,9 @@ Partial Class UserRoofComplete
     Private m_ColorOutOfRoof As System.Drawing.Color
     Private m_ColorZoneF As System.Drawing.Color
     Private m_ColorZoneG As System.Drawing.Color
-    Private m_ColorPVModuleMonokristalline As System.Drawing.Color
-    Private m_ColorPVModulePolykristalline As System.Drawing.Color
-    Private m_ColorPVModuleCIS As System.Drawing.Color
+    Private m_ColorPVModuleMonokristalline As System.Drawing.Color = System.Drawing.Color.DarkBlue
+    Private m_ColorPVModulePolykristalline As System.Drawing.Color = System.Drawing.Color.Blue
+    Private m_ColorPVModuleCIS As System.Drawing.Color = System.Drawing.Color.Black
     Private m_ColorRafterSelected As System.Drawing.Color
     Private m_ColorModulTraegerSelektiert As System.Drawing.Color
     Private m_ColorModulTraegerNichtSelektiert As System.Drawing.Color

@@ -110,4 +110,61 @@ Public Class X12Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Das Modulfeld (5 x 2 mit dem mitgelieferten 400-W-Modul hochkant, 1134 x 1722 mm, Dach 8 m x 5 m,
+    ''' Kamin) nach dem Jahresschatten über das Menü, der die Zeichnung in ihre Daten und zurück liest: jedes
+    ''' Modul bleibt hochkant (Zoom 1: 1134 / 10 = 113 x 1722 / 10 = 172 Pixel), und DrawModule malt es in
+    ''' der Modulfarbe des Dachs (monokristallin, DarkBlue) mit schwarzem Rand.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulfeld_NachJahresschatten_HochkantInModulfarbeGezeichnet()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
+            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
+            ModPVscout.g_projekt.Standort.ZeitZone = 1
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Dachzeichnung.AktivesElement
+                dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 5, 2, True, -1, False)
+                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 650, 380, 0.6D, 0.6D, 0, 1.5D, 0))
+
+                GetType(FrmMain).GetMethod("calcVerschattungJahresschatten", c_Privat).Invoke(hauptfenster, New Object() {Nothing, EventArgs.Empty})
+
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
+                Assert.Equal(10, elemente.ListePVModule.Count)
+                Using bild As New Bitmap(1000, 700)
+                    Using grafik As Graphics = Graphics.FromImage(bild)
+                        elemente.DrawModule(grafik)
+                    End Using
+                    For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In elemente.ListePVModule
+                        Assert.True(modul.Hochkant)
+                        Assert.Equal(New Size(113, 172), modul.Size)
+                        Dim mitte As New Point(modul.Left + versatz.X + 56, modul.Top + versatz.Y + 86)
+                        Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(mitte.X, mitte.Y).ToArgb())
+                        Assert.Equal(Color.Black.ToArgb(), bild.GetPixel(modul.Left + versatz.X, mitte.Y).ToArgb())
+                    Next
+                End Using
+            End Using
+        End Using
+    End Sub
+
 End Class

@@ -707,16 +707,22 @@ Partial Class PVModul
     End Sub
 
     ''' <summary>
-    ''' Zeichnet das Modul mit dem Bild des Dachs für seine Ausrichtung und Auswahl; updateImage legt es danach
-    ''' aus BackgroundImage in seinen Zwischenspeicher (ein Aufruf von updateImage hier liefe im Kreis).
+    ''' Zeichnet das Bild des Moduls in seiner Groesse: ein Rechteck in der Modulfarbe des Dachs (nach
+    ''' Zellmaterial und Zelltechnologie), markiert oder fehlerhaft in der Auswahlfarbe, mit Rand. updateImage
+    ''' legt es danach aus BackgroundImage bzw. getImage in seinen Zwischenspeicher (ein Aufruf von
+    ''' updateImage hier liefe im Kreis).
     ''' </summary>
     Public Sub drawImage()
-        If parentRoofElemente Is Nothing Then Return
-        If m_Hochkant Then
-            Me.BackgroundImage = If(Selected OrElse HasError, parentRoofElemente.ModulbildHochkantSelektiert, parentRoofElemente.ModulbildHochkant)
-        Else
-            Me.BackgroundImage = If(Selected OrElse HasError, parentRoofElemente.ModulbildQuerkantSelektiert, parentRoofElemente.ModulbildQuerkant)
-        End If
+        If parentRoofElemente Is Nothing OrElse Me.Width <= 0 OrElse Me.Height <= 0 Then Return
+        Dim dach As UserRoofComplete = parentRoofElemente.parentRoof
+        Dim bild As New Bitmap(Me.Width, Me.Height)
+        Using grafik As Graphics = Graphics.FromImage(bild), _
+              pinsel As Brush = If(Selected OrElse HasError, New SolidBrush(dach.ColorAuswahl), dach.getBrushPVModule(dach.ModulMaterial, dach.ModulTechnologie))
+            grafik.FillRectangle(pinsel, 0, 0, bild.Width, bild.Height)
+            grafik.DrawRectangle(Pens.Black, 0, 0, bild.Width - 1, bild.Height - 1)
+        End Using
+        Me.BackgroundImage = bild
+        Me.setImage(bild)
     End Sub
 
 

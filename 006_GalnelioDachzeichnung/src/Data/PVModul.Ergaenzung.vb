@@ -8,9 +8,10 @@ Partial Class PVModul
         MyBase.New()
     End Sub
 
-    ''' <summary>The data of a drawn PVModul, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
+    ''' <summary>The data of a drawn PVModul: its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm) and its orientation.</summary>
     Public Sub New(ByVal p_Control As Controls.PVModul, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
         MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+        Me.Hochkant = p_Control.Hochkant
     End Sub
 
     Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
