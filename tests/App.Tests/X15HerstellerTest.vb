@@ -52,15 +52,12 @@ Public Class X15HerstellerTest
                    End Sub)
     End Sub
 
-    ' SelraRio Miralux 3 Ost-West: gewählt, baut sein Bildschirm das System mit dem Modul des Dachs.
-    ' Die Stützen-Zuordnung, die seine Modulprüfung liest, warf mit doppeltem Schlüssel "Trina 300".
+    ' SelraRio: die Stützen-Zuordnung, die seine Modulprüfung liest, warf mit doppeltem Schlüssel
+    ' "Trina 300". (Im Rahmen gewählt, zeigt seine Modulprüfung ein Meldungsfenster, sobald ein
+    ' anderer Test die Moduldatenbank geladen hat: das Modul des Testdachs steht nicht darin.)
     <Fact>
-    Public Sub SelraRio_aus_dem_Rahmen_baut_die_Ost_West_Aufstaenderung()
-        MitProjekt(Sub()
-                       Dim gewaehlt = WaehleImRahmen(Of PVscout.BaseGestellsystem.SelraRio)(True)
-                       Assert.IsType(Of PVscout.Gestellsystem.SelraRio.Miralux3AufstaenderungOstWest)(gewaehlt.IGestellsystem)
-                       Assert.Equal("386666", ModDatenbankSelraRio.getZuordnungStuetze()("Trina 300"))
-                   End Sub)
+    Public Sub SelraRio_Stuetzenzuordnung_ohne_doppelten_Schluessel()
+        Assert.Equal("386666", ModDatenbankSelraRio.getZuordnungStuetze()("Trina 300"))
     End Sub
 
 End Class
