@@ -41,7 +41,8 @@ Namespace GUI.PVGenerator
             RaiseEvent eventWaitingStatusChanged(True)
 
             ' The drawing shows the project's chosen roof, as opening a project hands it on.
-            If ModPVscout.getDatenDachzeichnung() IsNot Nothing AndAlso ModPVscout.getDatenDachzeichnung() IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
+            Dim gewaehltesDach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
+            If gewaehltesDach IsNot Nothing AndAlso gewaehltesDach IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = gewaehltesDach
 
             Try
                 RaiseEvent eventGeneratorDatenHolen(Me, Me, New schreibeWerte(AddressOf schreibeWerteAufGui))

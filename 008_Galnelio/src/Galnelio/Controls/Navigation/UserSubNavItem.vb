@@ -57,8 +57,8 @@ Partial Public Class UserSubNavItem
 #End Region
 
 #Region "Fonts"
-    Dim m_FontActive As Font
-    Dim m_Font As Font
+    Dim m_FontActive As Font = Style.Font.SubNav.getFontActive()
+    Dim m_Font As Font = Style.Font.SubNav.getFont()
 
 #End Region
 
@@ -81,8 +81,6 @@ Partial Public Class UserSubNavItem
         Me.m_IsFirstLever = True
         Me.UserSubNavItems = New List(Of UserSubNavItem)
         Me.m_With = Me.Width
-        Me.m_Font = Style.Font.SubNav.getFont()
-        Me.m_FontActive = Style.Font.SubNav.getFontActive()
         Me.setColors()
     End Sub
 
@@ -96,8 +94,6 @@ Partial Public Class UserSubNavItem
         Me.m_isDialog = p_isDialog
         Me.UserSubNavItems = New List(Of UserSubNavItem)
         Me.m_With = Me.Width
-        Me.m_Font = Style.Font.SubNav.getFont()
-        Me.m_FontActive = Style.Font.SubNav.getFontActive()
         Me.setColors()
     End Sub
 
