@@ -60,8 +60,8 @@ Public Class FrmStandortPL
    ''' <remarks></remarks>
    Private Sub initRegisterkarte()
 
-      Me.userRegisterkarten.addRegisterkarte(STA_LASTZONEN_PL_SCHNEE, STA_LASTZONEN_PL_SCHNEE)
-      Me.userRegisterkarten.addRegisterkarte(STA_LASTZONEN_PL_WIND, STA_LASTZONEN_PL_WIND)
+      Me.userRegisterkarten.addRegisterkarte(STA_LASTZONEN_PL_SCHNEE, Me.pSchneelastzonenkartePL.Name)
+      Me.userRegisterkarten.addRegisterkarte(STA_LASTZONEN_PL_WIND, Me.pWindlastzonenkartePL.Name)
 
    End Sub
 

@@ -170,4 +170,16 @@ Partial Public Module ModPVscout
         Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(p_Pfad, p_Objekt, p_Typ, p_boOverwrite)
     End Function
 
+    ''' <summary>
+    ''' Written from its caller (Galnelio/Abwicklung.New): sets every writable property of p_Objekt
+    ''' that carries a DefaultValue attribute to that value (the properties' standard values).
+    ''' </summary>
+    Public Sub eigenschaftenStandardWerte(Of T)(ByVal p_Objekt As T)
+        If p_Objekt Is Nothing Then Return
+        For Each l_Eigenschaft As System.ComponentModel.PropertyDescriptor In System.ComponentModel.TypeDescriptor.GetProperties(GetType(T))
+            Dim l_Standard = TryCast(l_Eigenschaft.Attributes(GetType(System.ComponentModel.DefaultValueAttribute)), System.ComponentModel.DefaultValueAttribute)
+            If l_Standard IsNot Nothing AndAlso Not l_Eigenschaft.IsReadOnly Then l_Eigenschaft.SetValue(p_Objekt, l_Standard.Value)
+        Next
+    End Sub
+
 End Module

@@ -82,4 +82,30 @@ Partial Public Class UserStandort
         Return p_Standort.Ort
     End Function
 
+    ' Written from its caller (UserStandort.10, the Swiss zone map): the first control up the parent
+    ' chain that is of the given type (the form the page lies on), Nothing if there is none.
+    Private Function GetParent(ByVal p_Typ As Type) As Control
+        Dim l_Control As Control = Me.Parent
+        While l_Control IsNot Nothing AndAlso Not p_Typ.IsInstanceOfType(l_Control)
+            l_Control = l_Control.Parent
+        End While
+        Return l_Control
+    End Function
+
+    ' Written from its caller (UserStandort.10): the text numbers the page's titles are given by.
+    Private NotInheritable Class ID
+        ''' <summary>Der Titel der Schweizer Zonenkarte (Text 6242).</summary>
+        Public Shared ReadOnly Property W6242 As String
+            Get
+                Return Galnelio.Sprache.Sprache.getText(6242)
+            End Get
+        End Property
+    End Class
+
+    ' Written from its caller (init_SZ_WZ_ES, UserStandort.15): once both zone lists of Spain are
+    ' filled, the first zone of each is chosen, as the other countries do (select_First_Item_Combo_SZ_WZ).
+    Private Sub init_ES()
+        select_First_Item_Combo_SZ_WZ()
+    End Sub
+
 End Class

@@ -198,7 +198,7 @@ Partial Public Class UserVerbrauch
         Me.teVerbrauchJahr.AllowTranslation = True
         Me.teVerbrauchJahr.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
         Me.teVerbrauchJahr.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-        Me.teVerbrauchJahr.CheckInput = True
+        Me.teVerbrauchJahr.CheckMinMaxValue = True
         Me.teVerbrauchJahr.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
         Me.teVerbrauchJahr.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
         Me.teVerbrauchJahr.FrameColor = System.Drawing.Color.White
