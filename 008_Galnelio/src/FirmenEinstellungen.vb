@@ -908,7 +908,7 @@ Partial Public Class FirmenEinstellungen
             m_headerAktiveTitleForeColor = Color.LightGray
             m_DefaultSecondDefaultBackColor = Color.White
             m_SecondDefaultForeColor = Color.White
-            m_SubBackColor = Color.White
+            m_SubBackColor = Color.FromArgb(39, 58, 137)
             m_SubAktivBackColor = Color.White
             m_DefaultErrorForeColor = Color.LightSalmon
             m_LightGrayBackColor = Color.FromArgb(165, 165, 165)
@@ -1069,7 +1069,7 @@ Partial Public Class FirmenEinstellungen
 
         Public Property regKartensubBackColor As Color
             Get
-                ' Stored in m_SubBackColor, which starts white.
+                ' Stored in m_SubBackColor, which starts as the dark band (39, 58, 137) that first-level steps sit on.
                 Return m_SubBackColor
             End Get
             Set(ByVal value As Color)

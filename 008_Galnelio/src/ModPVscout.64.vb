@@ -22,14 +22,14 @@ Partial Module ModPVscout
         ' entry, and the caption of the parent menu entry. An empty parent marks a top-level step,
         ' and the screen name given here is what child entries use to refer to it.
         navigationsItemListe.Add(MenuePunkt.Project, New FirmenEinstellungen.NavigationsItem("", "Q07Anl", False, "", ""))
-        ' An entry with an empty screen opens nothing of its own. It only places the step under
-        ' the screen named in the fourth argument.
-        navigationsItemListe.Add(MenuePunkt.Location, New FirmenEinstellungen.NavigationsItem("", "", False, "Q07Anl", ""))
+        ' The location and roof-choice steps name the screen they open as the other steps do (the page's type without
+        ' "User", UserMainFrame.setAktive); their captions are hidden strings and stay empty.
+        navigationsItemListe.Add(MenuePunkt.Location, New FirmenEinstellungen.NavigationsItem("", "Standort", False, "Q07Anl", ""))
         navigationsItemListe.Add(MenuePunkt.Verbrauch, New FirmenEinstellungen.NavigationsItem("Strombedarf", "Verbrauch", False, "Q07Anl", ""))
         navigationsItemListe.Add(MenuePunkt.Projektdaten, New FirmenEinstellungen.NavigationsItem("Projektdaten", "Projektdaten", False, "Q07Anl", ""))
         navigationsItemListe.Add(MenuePunkt.Kundendaten, New FirmenEinstellungen.NavigationsItem("Kundendaten", "Kundendaten", False, "Q07Anl", ""))
         navigationsItemListe.Add(MenuePunkt.PVGenerator, New FirmenEinstellungen.NavigationsItem("Erzeugeranpassung", "PVGenerator", False, "", ""))
-        navigationsItemListe.Add(MenuePunkt.DachAuswahl, New FirmenEinstellungen.NavigationsItem("", "", False, "PVGenerator", ""))
+        navigationsItemListe.Add(MenuePunkt.DachAuswahl, New FirmenEinstellungen.NavigationsItem("", "DachAuswahl", False, "PVGenerator", ""))
         ' This entry opens the same screen as its parent step, so one screen can stand for more
         ' than one entry.
         navigationsItemListe.Add(MenuePunkt.Generatorparameter, New FirmenEinstellungen.NavigationsItem("Spitzenleistung", "PVGenerator", False, "PVGenerator", ""))

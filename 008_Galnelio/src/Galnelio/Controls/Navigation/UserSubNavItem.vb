@@ -650,7 +650,8 @@ Partial Public Class UserSubNavItem
 
 
     ''' <summary>
-    ''' Does nothing when ItemKey is null or empty. ParentForm must be a FrmMain, because the
+    ''' Does nothing when the step names no screen (userControlName, as UserSubNavItem_Click asks; a
+    ''' caption key may be empty). ParentForm must be a FrmMain, because the
     ''' container and wizard calls go through it.
     ''' </summary>
     Public Sub SetActive()
@@ -659,7 +660,7 @@ Partial Public Class UserSubNavItem
         Dim stoersegmentHoehe, stoersegmentTraufe, stoersegmentFirsthoehe, stoersegmentAufstaenderung As Decimal
         Dim _UserControlName As String
 
-        If Not String.IsNullOrEmpty(Me.ItemKey) Then
+        If Not String.IsNullOrEmpty(Me.userControlName) Then
 
             'removes all usercontrols
             For Each subCon In TryCast(Me.ParentForm, FrmMain).navUserHelpFrameUserContainer.Controls
