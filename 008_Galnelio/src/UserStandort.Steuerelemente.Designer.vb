@@ -80,4 +80,48 @@ Partial Class UserStandort
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die Maske hat im Build keinen Designer-Lauf (kein InitializeComponent): die Steuerelemente,
+    ''' die UserStandort.Designer.vb nur nennt, entstehen hier. Sichtbar liegen die Standortauswahl,
+    ''' die drei Zonenlisten (Schneelast, Windlast, Geländekategorie) mit ihren Beschriftungen, die
+    ''' manuelle Lasteingabe und die Höhe; die Listen tragen die deutschen Zonen (der Standardstandort),
+    ''' bis ein Land gewählt ist, und melden eine Wahl über ihre Handler (add_Zone_ComboHandler).
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+        Me.UserStandortAuswahl1 = New Galnelio.Controls.UserStandortAuswahl() With {.Name = "UserStandortAuswahl1", .Location = New System.Drawing.Point(20, 20)}
+        Me.pSchneelastzonenkarteGR = New Galnelio.Controls.PanelWithPictureBoxLanguage() With {.Name = "pSchneelastzonenkarteGR", .Visible = False}
+        Me.pWindlastzonenkarteGR = New Galnelio.Controls.PanelWithPictureBoxLanguage() With {.Name = "pWindlastzonenkarteGR", .Visible = False}
+        Me.labSchneelastzoneTitel = New Galnelio.Controls.LabelLanguage() With {.Name = "labSchneelastzoneTitel"}
+        Me.comboSchneelastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSchneelastzone", .Location = New System.Drawing.Point(200, 170), .Width = 200}
+        Me.comboWindlastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboWindlastzone", .Location = New System.Drawing.Point(200, 200), .Width = 200}
+        Me.comboGelaendekategorie = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboGelaendekategorie", .Location = New System.Drawing.Point(200, 230), .Width = 200}
+        Me.comboSchneelastzoneSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSchneelastzoneSmall"}
+        Me.comboWindlastzoneSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboWindlastzoneSmall"}
+        Me.comboGelaendekategorieSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboGelaendekategorieSmall"}
+        Me.labAuswahlSLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlSLZSmall", .Location = New System.Drawing.Point(20, 173), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Schneelastzone")}
+        Me.labAuswahlWLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlWLZSmall", .Location = New System.Drawing.Point(20, 203), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Windlastzone")}
+        Me.labAuswahlGelaendekategorieSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlGelaendekategorieSmall", .Location = New System.Drawing.Point(20, 233), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Geländekategorie")}
+        Me.panWindlastzoneDummyBorder = New Galnelio.Controls.Panel() With {.Name = "panWindlastzoneDummyBorder"}
+        Me.panSchnelastZoneDummyBorder = New Galnelio.Controls.Panel() With {.Name = "panSchnelastZoneDummyBorder"}
+        Me.panGelaendekategorieDummyBorderBottom = New Galnelio.Controls.Panel() With {.Name = "panGelaendekategorieDummyBorderBottom"}
+        Me.panGelaendekaetgorieDummyBorderMiddle = New Galnelio.Controls.Panel() With {.Name = "panGelaendekaetgorieDummyBorderMiddle"}
+        Me.grpSWManuell = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpSWManuell"}
+        Me.cbTiefland = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbTiefland"}
+        Me.labSchneelastAmBoden = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labSchneelastAmBoden"}
+        Me.labWindgeschwindigkeit = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labWindgeschwindigkeit"}
+        Me.cbLasteingabe = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbLasteingabe"}
+        Me.labStadtrand = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "labStadtrand"}
+        Me.labKuestenabstand = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "labKuestenabstand"}
+        Me.cbx_manuelleLasteingabe.Location = New System.Drawing.Point(20, 265)
+        Me.cbx_manuelleLasteingabe.Width = 380
+        Me.cbx_manuelleLasteingabe.Text = Galnelio.Sprache.Sprache.getText("manuelle Lasteingabe")
+        Me.keyinBenutzerHNN.Location = New System.Drawing.Point(200, 295)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.UserStandortAuswahl1, Me.labAuswahlSLZSmall, Me.comboSchneelastzone, Me.labAuswahlWLZSmall, Me.comboWindlastzone,
+                                                                 Me.labAuswahlGelaendekategorieSmall, Me.comboGelaendekategorie, Me.cbx_manuelleLasteingabe, Me.keyinBenutzerHNN})
+        Me.init_SZ_WZ_DE()
+        Me.init_GK_DE()
+        Me.add_Zone_ComboHandler()
+    End Sub
+
 End Class

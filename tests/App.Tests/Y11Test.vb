@@ -20,7 +20,8 @@ Public Class Y11Test
 
     ''' <summary>
     ''' Die Schritte "Standort" (Gruppe Projekt) und "Dachauswahl" (Gruppe Erzeugeranpassung): ein
-    ''' Klick zeigt die Standort- bzw. die Dachauswahlmaske (vorher hatten beide keinen Namen, und der
+    ''' Klick zeigt die Standort- bzw. die Dachauswahlmaske (die Standortmaske mit ihren Zonenlisten: eine dort gewählte
+    ''' Schneelastzone steht im Projekt) (vorher hatten beide keinen Namen, und der
     ''' Klick wurde abgewiesen); der aktive Schritt schreibt seine Beschriftung (Kopfzeilenfarbe, weiß)
     ''' auf das dunkle Band der Unternavigation, nicht auf Weiß.
     ''' </summary>
@@ -33,13 +34,19 @@ Public Class Y11Test
                 ModPVscout.g_projekt = New Projekt()
                 Using hauptfenster As New FrmMain()
                     ModPVscout.g_dlgMain = hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
                     hauptfenster.initialisieren()
                     hauptfenster.Show()
                     hauptfenster.Size = New System.Drawing.Size(1270, 1000)
 
                     Dim standort = klickeSchritt(hauptfenster, "Q07Anl", "Standort")
-                    Assert.IsType(Of UserStandort)(hauptfenster.m_userFrame.SelectedElement)
+                    Dim seite = Assert.IsType(Of UserStandort)(hauptfenster.m_userFrame.SelectedElement)
                     Assert.True(standort.ItemActive)
+                    ' die Maske zeigt die Schneelastzonen des Standardstandorts (Deutschland), und eine
+                    ' gewählte Zone geht über das Hauptfenster ins Projekt
+                    Assert.Equal(Galnelio.Standort.Typ.Schneelastzone.getSchneelastZonenDe().Length, seite.comboSchneelastzone.Items.Count)
+                    seite.comboSchneelastzone.SelectedIndex = 2
+                    Assert.Same(seite.comboSchneelastzone.Items(2), ModPVscout.g_projekt.Schneelastzone)
                     Assert.NotEqual(Style.Color.Allgemein.getRegKartenSubBackColor().ToArgb(), Style.Color.Allgemein.getHeaderTitelForecolor().ToArgb())
 
                     klickeSchritt(hauptfenster, "PVGenerator", "DachAuswahl")
