@@ -7,6 +7,7 @@ Partial Public Class UserVerbrauch
         If ModPVscout.g_projekt Is Nothing Then Return
         Me.tbGesamtverbauchJahr.setValue(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
         Me.cbAkkuBeachten.Checked = ModPVscout.g_projekt.Verbrauch_Akku_Beachten
+        zeigeLastgang()
     End Sub
 
     ' ... and taken back into the project (setDeaktiv).
@@ -51,5 +52,32 @@ Partial Public Class UserVerbrauch
         l_Tabelle.DefaultView.Sort = "Zeitpunkt"
         Return l_Tabelle.DefaultView.ToTable()
     End Function
+
+    ' Written from its callers (initalizeUltraChart, UserVerbrauch.vb): the consumption chart is the
+    ' page's load-profile chart (chartLastgang, which fillchartLastgang fills) ...
+    Private Property UltraChartVerbrauch As Infragistics.Win.UltraWinChart.UltraChart
+        Get
+            Return chartLastgang
+        End Get
+        Set(ByVal value As Infragistics.Win.UltraWinChart.UltraChart)
+            chartLastgang = value
+        End Set
+    End Property
+
+    ' ... and it lies on the page's chart area (panDiagrammLastgang).
+    Private ReadOnly Property PanelChart As Galnelio.Controls.Panel
+        Get
+            Return panDiagrammLastgang
+        End Get
+    End Property
+
+    ' Written from its callers (ladeVerbrauch): the chart shows the project's current load profile
+    ' over the year (getAktuellenLastgang); without one it stays as it is.
+    Private Sub zeigeLastgang()
+        Dim l_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data = ModPVscout.getAktuellenLastgang(False)
+        If l_Lastgang Is Nothing Then Return
+        Dim l_Zeitpunkte As DateTime() = l_Lastgang.Werte.Select(Function(w) w.Zeitpunkt).ToArray()
+        fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Lastgang.Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), True)
+    End Sub
 
 End Class

@@ -58,4 +58,53 @@ Public Class Y11Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Schritt "Strombedarf" zeigt den Lastgang des Projekts im Verbrauchsdiagramm (vorher wurde
+    ''' das Diagramm nie angelegt und nie gefüllt): das Haushaltsprofil aus der mitgelieferten Vorlage
+    ''' 2010, auf 3000 kWh skaliert (wie X11Test), gibt 12 Monatszeilen, die erste mit 416,37 W.
+    ''' </summary>
+    <Fact>
+    Public Sub Verbrauch_zeigt_den_Lastgang_im_Diagramm()
+        Dim l_Feld As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Using l_Start As New W18Start()
+            Try
+                Dim l_Anwender As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "y11_" & Guid.NewGuid().ToString("N"))
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Anwender)
+                Dim l_Db As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+                System.IO.Directory.CreateDirectory(l_Db)
+                Dim l_Ordner As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+                While Not System.IO.Directory.Exists(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio"))
+                    l_Ordner = l_Ordner.Parent
+                End While
+                System.IO.File.Copy(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio", "data", "Datenbank", "Datenbank_Lastprofil_Datasets.dat"),
+                                    System.IO.Path.Combine(l_Db, "Datenbank_Lastprofil_Datasets.dat"))
+                l_Feld.SetValue(Nothing, Nothing)
+                Dim l_Profil As New System.Text.StringBuilder()
+                Using l_Writer As New System.IO.StringWriter(l_Profil)
+                    Call New System.Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Profil)).Serialize(l_Writer, Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Haushalt_ermittelt)
+                End Using
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Lastgangtyp = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString()
+                ModPVscout.g_projekt.LastprofilDaten = l_Profil.ToString()
+                ModPVscout.g_projekt.Lastprofil_Datenjahr = "2010"
+                ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = 3000D
+
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("Verbrauch", False)
+                    Dim seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
+                    Assert.Same(seite.panDiagrammLastgang, seite.chartLastgang.Parent)
+                    Dim l_Tabelle = DirectCast(seite.chartLastgang.DataSource, System.Data.DataTable)
+                    Assert.Equal(12, l_Tabelle.Rows.Count)
+                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)("Wert")), 2)
+                End Using
+            Finally
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
+                l_Feld.SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
+
 End Class
