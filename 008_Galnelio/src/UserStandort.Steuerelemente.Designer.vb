@@ -124,4 +124,35 @@ Partial Class UserStandort
         Me.add_Zone_ComboHandler()
     End Sub
 
+    ' Written from their callers (Typ200.Standort: init_GK_xx, activateGKPics, deselectGK): the five
+    ' terrain category pictures 0, I, II, III, IV are the page's pictures pGelaendeKategorie1 to 5.
+    Private ReadOnly Property pic_GK_0 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie1
+        End Get
+    End Property
+    Private ReadOnly Property pic_GK_I As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie2
+        End Get
+    End Property
+    Private ReadOnly Property pic_GK_II As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie3
+        End Get
+    End Property
+    Private ReadOnly Property pic_GK_III As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie4
+        End Get
+    End Property
+    Private ReadOnly Property pic_GK_IV As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie5
+        End Get
+    End Property
+
+    ''' <summary>Written from its caller (Typ200.Standort.get_Position_y_for_parameter): the option whose state moves the parameter group up or down.</summary>
+    Friend WithEvents chk_Multi_POD As New Galnelio.Controls.CheckBoxLanguage()
+
 End Class
