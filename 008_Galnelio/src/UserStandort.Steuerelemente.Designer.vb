@@ -155,4 +155,32 @@ Partial Class UserStandort
     ''' <summary>Written from its caller (Typ200.Standort.get_Position_y_for_parameter): the option whose state moves the parameter group up or down.</summary>
     Friend WithEvents chk_Multi_POD As New Galnelio.Controls.CheckBoxLanguage()
 
+    ' Written from their caller (Userstandort.12.setGK): the five terrain classes 0 to 4 are, as the
+    ' pic_GK_ names above, the page's terrain category pictures pGelaendeKategorie1 to 5.
+    Private ReadOnly Property RadioGK0 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie1
+        End Get
+    End Property
+    Private ReadOnly Property RadioGK1 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie2
+        End Get
+    End Property
+    Private ReadOnly Property RadioGK2 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie3
+        End Get
+    End Property
+    Private ReadOnly Property RadioGK3 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie4
+        End Get
+    End Property
+    Private ReadOnly Property RadioGK4 As Galnelio.Controls.RadioButton.RadioButtonPicture
+        Get
+            Return pGelaendeKategorie5
+        End Get
+    End Property
+
 End Class

@@ -45,6 +45,16 @@ Namespace Galnelio.Standort.Typ
             Return getGelaendekategorienVon(p_gk)(p_Index)
         End Function
 
+        ''' <summary>
+        ''' Written from its caller (Userstandort.12.setGK): a category that names none, as the
+        ''' parameterless constructor makes it (no text key).
+        ''' </summary>
+        Public ReadOnly Property IsEmpty As Boolean
+            Get
+                Return String.IsNullOrEmpty(m_TextKey)
+            End Get
+        End Property
+
     End Class
 
 End Namespace
