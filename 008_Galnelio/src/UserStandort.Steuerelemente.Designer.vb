@@ -93,15 +93,15 @@ Partial Class UserStandort
         Me.pSchneelastzonenkarteGR = New Galnelio.Controls.PanelWithPictureBoxLanguage() With {.Name = "pSchneelastzonenkarteGR", .Visible = False}
         Me.pWindlastzonenkarteGR = New Galnelio.Controls.PanelWithPictureBoxLanguage() With {.Name = "pWindlastzonenkarteGR", .Visible = False}
         Me.labSchneelastzoneTitel = New Galnelio.Controls.LabelLanguage() With {.Name = "labSchneelastzoneTitel"}
-        Me.comboSchneelastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSchneelastzone", .Location = New System.Drawing.Point(200, 170), .Width = 200}
-        Me.comboWindlastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboWindlastzone", .Location = New System.Drawing.Point(200, 200), .Width = 200}
-        Me.comboGelaendekategorie = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboGelaendekategorie", .Location = New System.Drawing.Point(200, 230), .Width = 200}
+        Me.comboSchneelastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSchneelastzone", .Location = New System.Drawing.Point(200, 190), .Width = 200}
+        Me.comboWindlastzone = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboWindlastzone", .Location = New System.Drawing.Point(200, 220), .Width = 200}
+        Me.comboGelaendekategorie = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboGelaendekategorie", .Location = New System.Drawing.Point(200, 250), .Width = 200}
         Me.comboSchneelastzoneSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboSchneelastzoneSmall"}
         Me.comboWindlastzoneSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboWindlastzoneSmall"}
         Me.comboGelaendekategorieSmall = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboGelaendekategorieSmall"}
-        Me.labAuswahlSLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlSLZSmall", .Location = New System.Drawing.Point(20, 173), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Schneelastzone")}
-        Me.labAuswahlWLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlWLZSmall", .Location = New System.Drawing.Point(20, 203), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Windlastzone")}
-        Me.labAuswahlGelaendekategorieSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlGelaendekategorieSmall", .Location = New System.Drawing.Point(20, 233), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Geländekategorie")}
+        Me.labAuswahlSLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlSLZSmall", .Location = New System.Drawing.Point(20, 193), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Schneelastzone")}
+        Me.labAuswahlWLZSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlWLZSmall", .Location = New System.Drawing.Point(20, 223), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Windlastzone")}
+        Me.labAuswahlGelaendekategorieSmall = New Galnelio.Controls.LabelLanguage() With {.Name = "labAuswahlGelaendekategorieSmall", .Location = New System.Drawing.Point(20, 253), .Width = 170, .Text = Galnelio.Sprache.Sprache.getText("Geländekategorie")}
         Me.panWindlastzoneDummyBorder = New Galnelio.Controls.Panel() With {.Name = "panWindlastzoneDummyBorder"}
         Me.panSchnelastZoneDummyBorder = New Galnelio.Controls.Panel() With {.Name = "panSchnelastZoneDummyBorder"}
         Me.panGelaendekategorieDummyBorderBottom = New Galnelio.Controls.Panel() With {.Name = "panGelaendekategorieDummyBorderBottom"}
@@ -113,10 +113,10 @@ Partial Class UserStandort
         Me.cbLasteingabe = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbLasteingabe"}
         Me.labStadtrand = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "labStadtrand"}
         Me.labKuestenabstand = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "labKuestenabstand"}
-        Me.cbx_manuelleLasteingabe.Location = New System.Drawing.Point(20, 265)
+        Me.cbx_manuelleLasteingabe.Location = New System.Drawing.Point(20, 285)
         Me.cbx_manuelleLasteingabe.Width = 380
         Me.cbx_manuelleLasteingabe.Text = Galnelio.Sprache.Sprache.getText("manuelle Lasteingabe")
-        Me.keyinBenutzerHNN.Location = New System.Drawing.Point(200, 295)
+        Me.keyinBenutzerHNN.Location = New System.Drawing.Point(200, 315)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.UserStandortAuswahl1, Me.labAuswahlSLZSmall, Me.comboSchneelastzone, Me.labAuswahlWLZSmall, Me.comboWindlastzone,
                                                                  Me.labAuswahlGelaendekategorieSmall, Me.comboGelaendekategorie, Me.cbx_manuelleLasteingabe, Me.keyinBenutzerHNN})
         Me.init_SZ_WZ_DE()
