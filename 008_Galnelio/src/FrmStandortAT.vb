@@ -25,8 +25,8 @@ Partial Public Class FrmStandortAT
     Private Sub initRegisterkarte()
         ' The click handler compares SelectedID with these same keys, so they must stay identical
         ' in both places.
-        Me.userRegisterkarten.addRegisterkarte(TranslationsKey.SCHNEELASTZONE, TranslationsKey.SCHNEELASTZONE)
-        Me.userRegisterkarten.addRegisterkarte(TranslationsKey.WINDLASTZONE, TranslationsKey.WINDLASTZONE)
+        Me.userRegisterkarten.addRegisterkarte(TranslationsKey.SCHNEELASTZONE, "pSchneelastzonenKarteAT")
+        Me.userRegisterkarten.addRegisterkarte(TranslationsKey.WINDLASTZONE, "pWindlastzonenKarteAT")
     End Sub
 
     ''' <summary>
