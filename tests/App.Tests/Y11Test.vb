@@ -20,7 +20,7 @@ Public Class Y11Test
 
     ''' <summary>
     ''' Die Schritte "Standort" (Gruppe Projekt) und "Dachauswahl" (Gruppe Erzeugeranpassung): ein
-    ''' Klick zeigt die Standort- bzw. die Dachauswahlmaske (die Standortmaske mit ihren Zonenlisten: eine dort gewählte
+    ''' Klick zeigt die Standort- bzw. die Dachauswahlmaske mit dem Dach des Projekts (die Standortmaske mit ihren Zonenlisten: eine dort gewählte
     ''' Schneelastzone steht im Projekt) (vorher hatten beide keinen Namen, und der
     ''' Klick wurde abgewiesen); der aktive Schritt schreibt seine Beschriftung (Kopfzeilenfarbe, weiß)
     ''' auf das dunkle Band der Unternavigation, nicht auf Weiß.
@@ -50,7 +50,11 @@ Public Class Y11Test
                     Assert.NotEqual(Style.Color.Allgemein.getRegKartenSubBackColor().ToArgb(), Style.Color.Allgemein.getHeaderTitelForecolor().ToArgb())
 
                     klickeSchritt(hauptfenster, "PVGenerator", "DachAuswahl")
-                    Assert.IsType(Of UserDachAuswahl)(hauptfenster.m_userFrame.SelectedElement)
+                    Dim dachauswahl = Assert.IsType(Of UserDachAuswahl)(hauptfenster.m_userFrame.SelectedElement)
+                    ' das Dach des neuen Projekts steht mit seinem Bild in der Auswahl (sein Bild lief über,
+                    ' solange die Dachpunkte keine Eckpunkte trugen), und die Auswahl lässt sich verlassen
+                    Assert.Single(dachauswahl.flpDachauswahl.Controls.OfType(Of UserDachAuswahlelement)())
+                    Assert.True(dachauswahl.allowToNavigate())
                 End Using
             Finally
                 Style.Color.Allgemein.farbeinstellung = vorherFarben

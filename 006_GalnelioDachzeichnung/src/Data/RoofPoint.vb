@@ -22,6 +22,8 @@ Namespace Data
         Public Sub New(ByVal p_ID As Integer, ByVal p_Name As String, ByVal p_DirektePosition_mm As PointF)
             MyBase.New(p_ID, p_Name, Nothing)
             m_DirektePosition_mm = p_DirektePosition_mm
+            ' its corner, in m from the lower left, as the drawing (getBitmap) and the list view read it
+            Me.ListeEckpunkteVonLinksUnten_m.Add(New PointF(p_DirektePosition_mm.X / 1000, p_DirektePosition_mm.Y / 1000))
         End Sub
 #Region "Properties"
         Public Property DirektePosition_mm() As PointF
