@@ -1,4 +1,4 @@
-Partial Public Class UserGeneratorDaten
+﻿Partial Public Class UserGeneratorDaten
     Inherits Galnelio.UserControl
 
     ''' <summary>Die Seite als Absender ihrer Generatordaten (ModPVscout.15 gibt sie dem Rückruf der Seite mit).</summary>
@@ -216,6 +216,17 @@ Partial Public Class UserGeneratorDaten
     Private Sub setCoplanareAufstaenderTage()
         cbModulausrichtung.Enabled = rbpMontageFlachdach.Checked
         numAufstaenderwinkel.Enabled = rbpMontageFlachdach.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Die Auswahl der maximalen Modulreihenzahl (schreibeWerteAufGui wählt darin den gespeicherten Wert als Text, sonst
+    ''' den ersten Eintrag): die Reihenzahlen 1 bis 10.
+    ''' </summary>
+    Private Sub fuelleMaxModulreihenzahl()
+        cmbMaxModulreihenzahl.Items.Clear()
+        For l_Reihen As Integer = 1 To 10
+            cmbMaxModulreihenzahl.Items.Add(l_Reihen.ToString())
+        Next
     End Sub
 
 End Class

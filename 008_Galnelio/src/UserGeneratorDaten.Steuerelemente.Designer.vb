@@ -153,9 +153,13 @@
     ''' </summary>
     Public Property SideHeaderTextKey As String
 
+    Friend pnlDacharten As System.Windows.Forms.FlowLayoutPanel
+
     Public Sub New()
         InitializeComponent()
         InitializeSteuerelemente()
+        InitComboDachkonstruktionen()
+        fuelleMaxModulreihenzahl()
     End Sub
 
     Private Sub InitializeSteuerelemente()
@@ -168,7 +172,8 @@
         Me.chkbx_Cust_konterlattung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkbx_Cust_konterlattung", .Visible = False}
         Me.ComboDachdeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboDachdeckung", .Visible = False}
         Me.ComboMaterial = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboMaterial", .Visible = False}
-        Me.cbDachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbDachkonstruktion", .Visible = False}
+        ' the roof construction list the designer shows (ComboDachkonstruktion), under the names the code also calls it
+        Me.cbDachkonstruktion = Me.ComboDachkonstruktion
         Me.cbModulausrichtung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbModulausrichtung", .Visible = False}
         Me.cbSchneelastzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbSchneelastzone", .Visible = False}
         Me.cbWindzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbWindzone", .Visible = False}
@@ -176,7 +181,7 @@
         Me.cb_Dacheindeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Dacheindeckung", .Visible = False}
         Me.cb_auswahl_Blech = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Blech", .Visible = False}
         Me.cb_auswahl_Stahl = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Stahl", .Visible = False}
-        Me.cbo_Dachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbo_Dachkonstruktion", .Visible = False}
+        Me.cbo_Dachkonstruktion = Me.ComboDachkonstruktion
         Me.cbo_startposziegelraster = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbo_startposziegelraster", .Visible = False}
         Me.cmbDachkonstruktion = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cmbDachkonstruktion", .Visible = False}
         Me.cmbMaxModulreihenzahl = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cmbMaxModulreihenzahl", .Visible = False}
@@ -269,13 +274,13 @@
         Me.rbpAufstaendert = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpAufstaendert", .Visible = False}
         Me.rbpFassade = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFassade", .Visible = False}
         ' the roof-type pictures (declared in UserGeneratorDaten.Designer/.2.Designer, created by no designer part)
-        Me.rbpSatteldach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpSatteldach", .Visible = False}
-        Me.rbpPultdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPultdach", .Visible = False}
-        Me.rbpWalmdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpWalmdach", .Visible = False}
-        Me.rbpSchleppdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpSchleppdach", .Visible = False}
-        Me.rbpKrueppelwalmdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpKrueppelwalmdach", .Visible = False}
-        Me.rbpFlachdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFlachdach", .Visible = False}
-        Me.rbpDreieckdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpDreieckdach", .Visible = False}
+        Me.rbpSatteldach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpSatteldach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpPultdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpPultdach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpWalmdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpWalmdach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpSchleppdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpSchleppdach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpKrueppelwalmdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpKrueppelwalmdach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpFlachdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFlachdach", .Size = New System.Drawing.Size(48, 48)}
+        Me.rbpDreieckdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpDreieckdach", .Size = New System.Drawing.Size(48, 48)}
         Me.rbpFreiflaeche = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpFreiflaeche", .Visible = False}
         Me.rbpMontageAufdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageAufdach", .Visible = False}
         Me.rbpMontageFlachdach = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbpMontageFlachdach", .Visible = False}
@@ -311,9 +316,14 @@
         Me.txtWindlast = New Galnelio.Controls.TextBox() With {.Name = "txtWindlast", .Visible = False}
         Me.upBlitzschutz = New Galnelio.UserpartBlitzschutz() With {.Name = "upBlitzschutz", .Visible = False}
         Me.ucAktionsleiste = New UserAktionsleiste() With {.Name = "ucAktionsleiste", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.CheckBoxAufgestaendert, Me.CheckBoxModulausrichtungSueden, Me.CheckBoxTrapezblech, Me.CheckBoxTrapezblechZweispaltig, Me.chkAutoMontageebene, Me.chkDddachFreistellVordergrund, Me.chkbx_Cust_konterlattung, Me.ComboDachdeckung, Me.ComboMaterial, Me.cbDachkonstruktion, Me.cbModulausrichtung, Me.cbSchneelastzone, Me.cbWindzone, Me.cb_DachausrichtungKleinMP1, Me.cb_Dacheindeckung, Me.cb_auswahl_Blech, Me.cb_auswahl_Stahl, Me.cbo_Dachkonstruktion, Me.cbo_startposziegelraster, Me.cmbDachkonstruktion, Me.cmbMaxModulreihenzahl, Me.Label28, Me.LabelAbstandPfetten, Me.label_lbl_cust_EckTrapezFarbe, Me.label_staehleblech, Me.lbModulAusrichtung, Me.lblAnzahlModule, Me.lblDachueberstand, Me.lblEingabe1, Me.lblEingabe2, Me.lblEingabe3, Me.lblEingabe4, Me.lblFirsthoehe, Me.lblTraufhoehe, Me.lbl_Cust_TrapeztafelFarbe_Gruppieren, Me.lbl_cust_EckTrapezFarbe, Me.KantenDDW_Blechdicke_Rinne1000, Me.KantenDDW_Blechdicke_Stirn1000, Me.blechDropdown, Me.kantenDropdownGiebelActive, Me.kantenDropdownTraufeActive, Me.NumericUpDownAbstandPfetten, Me.NumericUpDownAzimut, Me.NumericUpDownDachbreite, Me.NumericUpDownDachlaenge, Me.NumericUpDownDachneigung, Me.NumericUpDownGebaeudehoehe, Me.NumericUpDownSparrenabstand, Me.NumericUpDownVorgabe, Me.NumericUpDownZusatzbreite, Me.NumericUpDownZusatzhoehe, Me.NumericUpDownZusatzlaenge, Me.ModulBreiteSpinner, Me.numAbstandModuleHorizontal, Me.numAbstandModuleVertikal, Me.numAbstandModulreihen, Me.numAnstellwinkel, Me.numAnzahlFelder, Me.numAnzahlModulreihen, Me.numAnzahlReihen, Me.numAufstaenderwinkel, Me.numAzimut, Me.numDachbreite, Me.numDachlaenge, Me.numDachneigung, Me.numDachueberstand, Me.numFirsthoehe, Me.numFirstlaenge, Me.numGebaeudehoehe, Me.numKrueppelwalmhoehe, Me.numLeistungGesamt, Me.numModulausrichtung, Me.numModulbreite, Me.numModulhoehe, Me.numNeigung, Me.numTraufhoehe, Me.zbRandabstandLinks, Me.zbRandabstandOben, Me.zbRandabstandRechts, Me.zbRandabstandUnten, Me.TextGebaeudeHoehe, Me.panModulausrichtung, Me.panSpaltenbreite, Me.panel_Cust_ziegelsysteme, Me.pnlDachOptionen, Me.pnlErgebnis, Me.pnlGenerator2Layout, Me.pnlOptionGeneric1Layout, Me.pnlOptionSchraeg1, Me.pnlOptionSchraeg2, Me.pnlWirtschaftlichkeitsdaten, Me.scrMainframeAnteil, Me.tlpOptionOrientierung, Me.picDachform, Me.picKreisbogen, Me.rb_cust_Blechtafeln, Me.rb_cust_Staehle, Me.rb_cust_TrapeztafelFarbe_Gruppieren, Me.rbnDachArtKeil, Me.rbnDachArtKrueppelwalm, Me.rbnDachArtMansard, Me.rbnDachArtPult, Me.rbnDachArtSattel, Me.rbnDachArtVordach, Me.rbnDachArtWalm, Me.rbnDachArtZelt, Me.rbnDachartFlach, Me.rbpAufstaendert, Me.rbpFassade, Me.rbpSatteldach, Me.rbpPultdach, Me.rbpWalmdach, Me.rbpSchleppdach, Me.rbpKrueppelwalmdach, Me.rbpFlachdach, Me.rbpDreieckdach, Me.rbpFreiflaeche, Me.rbpMontageAufdach, Me.rbpMontageFlachdach, Me.rbpMontageIndach, Me.rbpMontageSchraegdach, Me.rbpPVAbgehaengt, Me.rbpPVAufgestaendert, Me.rbpPVFlachdach, Me.rbpPVMast, Me.rbpSchraegdach, Me.buAuslegungStarten, Me.buBerechnungStarten, Me.buModuleBelegen, Me.buVerschattung, Me.txtAnstellwinkel, Me.txtDachbreite, Me.txtDachlaenge, Me.txtDachneigung, Me.txtFirstkanteHöhe2, Me.txtFirstkappenhöhe, Me.txtGebaeudehoehe, Me.txtHoeheUeberNN, Me.txtNeigung, Me.txtNeigungswinkel, Me.txtRaumausrichtung, Me.txtSchneelast, Me.txtSparrenabstand, Me.txtStreckeFirstKappen, Me.txtVerlustKabel, Me.txtVerlustMismatch, Me.txtVerlustVerschmutzung, Me.txtVerlustWechselrichter, Me.txtWindlast, Me.upBlitzschutz, Me.ucAktionsleiste, Me.navigationsLeiste, Me.generatorVorschau, Me.statusMonitorDach}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.CheckBoxAufgestaendert, Me.CheckBoxModulausrichtungSueden, Me.CheckBoxTrapezblech, Me.CheckBoxTrapezblechZweispaltig, Me.chkAutoMontageebene, Me.chkDddachFreistellVordergrund, Me.chkbx_Cust_konterlattung, Me.ComboDachdeckung, Me.ComboMaterial, Me.cbModulausrichtung, Me.cbSchneelastzone, Me.cbWindzone, Me.cb_DachausrichtungKleinMP1, Me.cb_Dacheindeckung, Me.cb_auswahl_Blech, Me.cb_auswahl_Stahl, Me.cbo_startposziegelraster, Me.cmbDachkonstruktion, Me.cmbMaxModulreihenzahl, Me.Label28, Me.LabelAbstandPfetten, Me.label_lbl_cust_EckTrapezFarbe, Me.label_staehleblech, Me.lbModulAusrichtung, Me.lblAnzahlModule, Me.lblDachueberstand, Me.lblEingabe1, Me.lblEingabe2, Me.lblEingabe3, Me.lblEingabe4, Me.lblFirsthoehe, Me.lblTraufhoehe, Me.lbl_Cust_TrapeztafelFarbe_Gruppieren, Me.lbl_cust_EckTrapezFarbe, Me.KantenDDW_Blechdicke_Rinne1000, Me.KantenDDW_Blechdicke_Stirn1000, Me.blechDropdown, Me.kantenDropdownGiebelActive, Me.kantenDropdownTraufeActive, Me.NumericUpDownAbstandPfetten, Me.NumericUpDownAzimut, Me.NumericUpDownDachbreite, Me.NumericUpDownDachlaenge, Me.NumericUpDownDachneigung, Me.NumericUpDownGebaeudehoehe, Me.NumericUpDownSparrenabstand, Me.NumericUpDownVorgabe, Me.NumericUpDownZusatzbreite, Me.NumericUpDownZusatzhoehe, Me.NumericUpDownZusatzlaenge, Me.ModulBreiteSpinner, Me.numAbstandModuleHorizontal, Me.numAbstandModuleVertikal, Me.numAbstandModulreihen, Me.numAnstellwinkel, Me.numAnzahlFelder, Me.numAnzahlModulreihen, Me.numAnzahlReihen, Me.numAufstaenderwinkel, Me.numAzimut, Me.numDachbreite, Me.numDachlaenge, Me.numDachneigung, Me.numDachueberstand, Me.numFirsthoehe, Me.numFirstlaenge, Me.numGebaeudehoehe, Me.numKrueppelwalmhoehe, Me.numLeistungGesamt, Me.numModulausrichtung, Me.numModulbreite, Me.numModulhoehe, Me.numNeigung, Me.numTraufhoehe, Me.zbRandabstandLinks, Me.zbRandabstandOben, Me.zbRandabstandRechts, Me.zbRandabstandUnten, Me.TextGebaeudeHoehe, Me.panModulausrichtung, Me.panSpaltenbreite, Me.panel_Cust_ziegelsysteme, Me.pnlDachOptionen, Me.pnlErgebnis, Me.pnlGenerator2Layout, Me.pnlOptionGeneric1Layout, Me.pnlOptionSchraeg1, Me.pnlOptionSchraeg2, Me.pnlWirtschaftlichkeitsdaten, Me.scrMainframeAnteil, Me.tlpOptionOrientierung, Me.picDachform, Me.picKreisbogen, Me.rb_cust_Blechtafeln, Me.rb_cust_Staehle, Me.rb_cust_TrapeztafelFarbe_Gruppieren, Me.rbnDachArtKeil, Me.rbnDachArtKrueppelwalm, Me.rbnDachArtMansard, Me.rbnDachArtPult, Me.rbnDachArtSattel, Me.rbnDachArtVordach, Me.rbnDachArtWalm, Me.rbnDachArtZelt, Me.rbnDachartFlach, Me.rbpAufstaendert, Me.rbpFassade, Me.rbpFreiflaeche, Me.rbpMontageAufdach, Me.rbpMontageFlachdach, Me.rbpMontageIndach, Me.rbpMontageSchraegdach, Me.rbpPVAbgehaengt, Me.rbpPVAufgestaendert, Me.rbpPVFlachdach, Me.rbpPVMast, Me.rbpSchraegdach, Me.buAuslegungStarten, Me.buBerechnungStarten, Me.buModuleBelegen, Me.buVerschattung, Me.txtAnstellwinkel, Me.txtDachbreite, Me.txtDachlaenge, Me.txtDachneigung, Me.txtFirstkanteHöhe2, Me.txtFirstkappenhöhe, Me.txtGebaeudehoehe, Me.txtHoeheUeberNN, Me.txtNeigung, Me.txtNeigungswinkel, Me.txtRaumausrichtung, Me.txtSchneelast, Me.txtSparrenabstand, Me.txtStreckeFirstKappen, Me.txtVerlustKabel, Me.txtVerlustMismatch, Me.txtVerlustVerschmutzung, Me.txtVerlustWechselrichter, Me.txtWindlast, Me.upBlitzschutz, Me.ucAktionsleiste, Me.navigationsLeiste, Me.generatorVorschau, Me.statusMonitorDach}
             Me.Controls.Add(ctrl)
         Next
+        ' The roof types are one group of their own (a picture button unchecks the others of its container: in the
+        ' page's container, choosing the mounting unchecked the roof type), shown in a row at the top of the page.
+        Me.pnlDacharten = New System.Windows.Forms.FlowLayoutPanel() With {.Name = "pnlDacharten", .Dock = System.Windows.Forms.DockStyle.Top, .AutoSize = True}
+        Me.pnlDacharten.Controls.AddRange(New System.Windows.Forms.Control() {Me.rbpSatteldach, Me.rbpPultdach, Me.rbpWalmdach, Me.rbpSchleppdach, Me.rbpKrueppelwalmdach, Me.rbpFlachdach, Me.rbpDreieckdach})
+        Me.Controls.Add(Me.pnlDacharten)
     End Sub
 
 End Class

@@ -1,4 +1,4 @@
-Imports System.Xml
+﻿Imports System.Xml
 Imports System.Drawing
 
 Namespace PVscout.Dachzeichnung
@@ -587,8 +587,23 @@ Namespace PVscout.Dachzeichnung
         Public Property blechdickeDachflaeche As Integer
         Public Property blechdickeGiebel As Integer
         Public Property blechdickeTraufe As Integer
+        ''' <summary>Länge und Höhe der Zeichnung: die Dachmaße a und b (je 10 m, bis die Eingaben sie setzen).</summary>
         Public Property mw_length As Single
+            Get
+                Return CSng(Me.DachAbmessung_a_mm)
+            End Get
+            Set(value As Single)
+                Me.DachAbmessung_a_mm = CDec(value)
+            End Set
+        End Property
         Public Property mw_height As Single
+            Get
+                Return CSng(Me.DachAbmessung_b_mm)
+            End Get
+            Set(value As Single)
+                Me.DachAbmessung_b_mm = CDec(value)
+            End Set
+        End Property
         Public Property periode_x As Integer
         Public Property rasterjustieren_x As Integer
         Public Property isDkAnzahlGesetzt As Boolean
