@@ -1,4 +1,4 @@
-Imports Galnelio.Sprache
+﻿Imports Galnelio.Sprache
 Imports Galnelio.Navigation
 
 Namespace Galnelio.Controls.Navigation
@@ -153,6 +153,10 @@ Partial Public Class UserMainFrame
             Me.add("FrmDach", userDachZeichnung1)
             p_frmMain.addHandlers(userDachZeichnung1)
             menuUserDachzeichnung = New GUI.PVGenerator.UserMenuDachzeichnung()
+            ' the roof drawing's menu bar stands above its drawing, and the main window answers its buttons
+            menuUserDachzeichnung.Dock = DockStyle.Top
+            userDachZeichnung1.Controls.Add(menuUserDachzeichnung)
+            p_frmMain.addHandlers(menuUserDachzeichnung)
 
             userAbfrageParameter1 = New GUI.Auslegung.UserAbfrageParameter
             setzeStandardWerte(userAbfrageParameter1, "userAbfrageParameter1")
