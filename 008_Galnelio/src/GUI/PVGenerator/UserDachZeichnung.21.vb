@@ -113,7 +113,7 @@ Namespace GUI.PVGenerator
             End If
 
             'Eurocode-Hinweis fuer IXRATEC, ausser bei Blechfalz und Kalzip
-            If TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem.Hersteller = Hersteller.IXRATEC _
+            If TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem.Hersteller = Hersteller.IXRATEC _
                 AndAlso TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.BLECHFALZ _
                 AndAlso TryCast(p_re.parentRoof.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung <> Dacheindeckung.KALZIPDACH Then
                 Dim objEurocode As New StatusMonitor.Objekt(StatusMonitor.Message.WARNUNG_RECTEC_EUROCODE, StatusMonitor.Farbe.OK, StatusMonitor.Show.ALWAYS)

@@ -1,4 +1,4 @@
-Imports Galnelio.Controls
+﻿Imports Galnelio.Controls
 Imports PVscout.Gestellsystem
 
 Namespace GUI.PVGenerator
@@ -30,8 +30,8 @@ Namespace GUI.PVGenerator
             sHaken = 0
             ' Anzahl Rafterpoints
             For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
-                ' Only rafter points on free roof area count as hooks.
-                If rp.FreeRoofArea Then
+                ' Only rafter points that are valid fastening points count as hooks.
+                If rp.BefestigungspunktGueltig Then
                     sHaken += 1
                 End If
             Next
@@ -40,7 +40,7 @@ Namespace GUI.PVGenerator
             ' Qm is a Double quotient: for example, 24 hooks over 12.5 m² gives 1.92. With zero
             ' module area, 0 hooks gives NaN and any other count gives +Infinity. Both make the
             ' comparison below false, so no message is added.
-            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.RALLATIX.BasisGestellRallaTix).getHakenProQm())
             ' Math.Round(Qm, 2) rounds halves to even. It only shapes the displayed value.
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
@@ -72,19 +72,19 @@ Namespace GUI.PVGenerator
             sHaken = 0
             ' Anzahl Rafterpoints
             For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
-                If rp.FreeRoofArea Then
+                If rp.BefestigungspunktGueltig Then
                     sHaken += 1
                 End If
             Next
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            ' The rack's Dachneigung is synced to the drawing's pitch before MaxHakenProQm is
+            ' The rack's Dachneigung_Grad is synced to the drawing's pitch before getHakenProQm is
             ' read. Reordering these steps would read the limit with the rack's old pitch. It is
             ' written only when the values differ.
-            If DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung <> CDec(Zeichnung.Dachneigung) Then
-                DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung = CDec(Zeichnung.Dachneigung)
+            If DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung_Grad <> CDec(Zeichnung.Dachneigung) Then
+                DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Dachneigung_Grad = CDec(Zeichnung.Dachneigung)
             End If
-            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).getHakenProQm())
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Sprache.getText(550)))
@@ -113,13 +113,13 @@ Namespace GUI.PVGenerator
             sHaken = 0
             ' Anzahl Rafterpoints
             For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
-                If rp.FreeRoofArea Then
+                If rp.BefestigungspunktGueltig Then
                     sHaken += 1
                 End If
             Next
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.LANNELIA.BasisGestellLANNELIA).getHakenProQm())
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Sprache.getText(550)))
@@ -148,13 +148,13 @@ Namespace GUI.PVGenerator
             sHaken = 0
             ' Anzahl Rafterpoints
             For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
-                If rp.FreeRoofArea Then
+                If rp.BefestigungspunktGueltig Then
                     sHaken += 1
                 End If
             Next
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).MaxHakenProQm)
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.Lanvotra.BasisGestellLanvotra).getHakenProQm())
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Sprache.getText(550)))
@@ -185,16 +185,16 @@ Namespace GUI.PVGenerator
             sHaken = 0
             ' Anzahl Rafterpoints
             For Each rp As Galnelio.Dachzeichnung.Controls.RafterPoint In DirectCast(Zeichnung.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).RafterPoints
-                If rp.FreeRoofArea Then
+                If rp.BefestigungspunktGueltig Then
                     sHaken += 1
                 End If
             Next
             dach = DirectCast(Zeichnung.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)
             ' Anzahl Haken durch Dachfläche
             Qm = sHaken / sFlaeche
-            ' The IXRATEC limit is looked up per roof form, so it is taken from the drawing's
-            ' Dachform.
-            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).MaxHakenProQm(dach.Dachform))
+            ' The IXRATEC limit is looked up per material of the roof (its fasteners' tables are
+            ' kept per Materialart), so it is taken from the drawing's Materialart.
+            QmMessung = CDbl(DirectCast(DatenDachzeichnung.Gestell, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).getHakenProQm(dach.Materialart))
             msg = New StatusMonitor.Message("",
                 String.Format("", QmMessung, Math.Round(Qm, 2)), "", True,
                 CStr(Galnelio.Sprache.Sprache.getText(550)))

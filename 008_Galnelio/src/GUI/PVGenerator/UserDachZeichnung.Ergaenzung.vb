@@ -1,4 +1,4 @@
-Namespace GUI.PVGenerator
+﻿Namespace GUI.PVGenerator
 Partial Class UserDachZeichnung
 
     ''' <summary>
@@ -62,6 +62,27 @@ Partial Class UserDachZeichnung
         Next
         If ergebnis.Count = 0 Then ergebnis.Add(0.0)
         Return ergebnis
+    End Function
+
+    ''' <summary>
+    ''' Die nächste vorhandene Stütze rechts der Bezugsposition (mm, aus erzeugeBodenschienenFrei geschrieben): die kleinste
+    ''' linke Kante der Schienen p_ListeSchienen, die die Höhe der Bezugsposition überdecken und mehr als p_MinAbstand_mm,
+    ''' höchstens p_MaxAbstand_mm rechts von ihr liegen; 0, wenn keine so liegt (die Aufrufer nehmen nur Werte über 0).
+    ''' </summary>
+    Private Function getNaechsteStuetzePosVonBreitestenMFabReferenzePos_mm(ByVal p_ListeSchienen As List(Of Galnelio.Dachzeichnung.Data.Rail), ByVal p_Bezug_mm As PointF, ByVal p_MaxAbstand_mm As Decimal, ByVal p_MinAbstand_mm As Decimal) As Decimal
+        Dim naechste As Decimal = 0
+        For Each schiene As Galnelio.Dachzeichnung.Data.Rail In p_ListeSchienen
+            If schiene.ListeEckpunkteVonLinksUnten_m Is Nothing OrElse schiene.ListeEckpunkteVonLinksUnten_m.Count = 0 Then Continue For
+            Dim links_mm As Decimal = CDec(schiene.ListeEckpunkteVonLinksUnten_m.Min(Function(p) p.X)) * 1000D
+            Dim unten_mm As Single = schiene.ListeEckpunkteVonLinksUnten_m.Min(Function(p) p.Y) * 1000.0F
+            Dim oben_mm As Single = schiene.ListeEckpunkteVonLinksUnten_m.Max(Function(p) p.Y) * 1000.0F
+            If p_Bezug_mm.Y < unten_mm OrElse p_Bezug_mm.Y > oben_mm Then Continue For
+            Dim abstand_mm As Decimal = links_mm - CDec(p_Bezug_mm.X)
+            If abstand_mm > p_MinAbstand_mm AndAlso abstand_mm <= p_MaxAbstand_mm AndAlso (naechste = 0 OrElse links_mm < naechste) Then
+                naechste = links_mm
+            End If
+        Next
+        Return naechste
     End Function
 
 End Class
