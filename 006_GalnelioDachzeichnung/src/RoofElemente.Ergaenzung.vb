@@ -1401,8 +1401,19 @@ Partial Public Class RoofElemente
     Public Property getCheckPasteModeOnly As Boolean
 
 
+    ''' <summary>
+    ''' Die Dachfläche, mit der DrawSchatten die Schatten beschneidet: das Vieleck der Eckpunkte der Dachdaten in cm von
+    ''' links unten (wie die Schatten), in die Zeichnung übertragen wie die Schatten vor dem Schnitt; Nothing ohne Dach.
+    ''' </summary>
     Public Function getDachRegion_cm() As Object
-        Return Nothing
+        If Me.parentRoof Is Nothing OrElse Me.parentRoof.DatenZeichnung Is Nothing Then Return Nothing
+        Dim ecken_m As PointF() = Me.parentRoof.DatenZeichnung.getDachEckpunkteVonLinksUnten_m()
+        If ecken_m Is Nothing OrElse ecken_m.Length < 3 Then Return Nothing
+        Dim pfad As New Drawing2D.GraphicsPath()
+        pfad.AddPolygon(ecken_m.Select(Function(p) New PointF(p.X * 100.0F, p.Y * 100.0F)).ToArray())
+        Dim dach As New Region(pfad)
+        dach.Transform(GetTransformationsMatrix())
+        Return dach
     End Function
 
 
@@ -2647,9 +2658,19 @@ Partial Public Class RoofElemente
         Return umkehrung
     End Function
 
-    ''' <summary>Von cm auf dem Dach in Pixel der Zeichnung: Massstab und Versatz.</summary>
+    ''' <summary>
+    ''' Von cm auf dem Dach (von links unten nach oben, wie Schatten und Dacheckpunkte) in Pixel der Zeichnung, wie die
+    ''' Module und Dachpunkte dort stehen: nach unten ab dem Ursprung (Origin_cm), Massstab, Versatz der Dachpunkte und
+    ''' die Bildlaufposition, die DrawModule den Modulen zugibt.
+    ''' </summary>
     Public Function GetTransformationsMatrix() As Drawing2D.Matrix
-        Return New Drawing2D.Matrix(Me.ScaleFactor, 0, 0, Me.ScaleFactor, m_OffsetXTemp_cm, m_OffsetYTemp_cm)
+        Dim bildlauf As Point = If(Me.parentRoof IsNot Nothing AndAlso Me.parentRoof.RoofFrame IsNot Nothing, Me.parentRoof.RoofFrame.AutoScrollPosition, Point.Empty)
+        Dim matrix As New Drawing2D.Matrix()
+        matrix.Translate(m_OffsetXTemp_cm + bildlauf.X, m_OffsetYTemp_cm + bildlauf.Y)
+        matrix.Scale(Me.ScaleFactor, Me.ScaleFactor)
+        matrix.Translate(Me.Origin_cm.X, Me.Origin_cm.Y)
+        matrix.Scale(1.0F, -1.0F)
+        Return matrix
     End Function
 
     ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>

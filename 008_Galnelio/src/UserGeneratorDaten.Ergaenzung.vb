@@ -1,4 +1,4 @@
-﻿Partial Public Class UserGeneratorDaten
+Partial Public Class UserGeneratorDaten
     Inherits Galnelio.UserControl
 
     ''' <summary>Die Seite als Absender ihrer Generatordaten (ModPVscout.15 gibt sie dem Rückruf der Seite mit).</summary>

@@ -75,4 +75,50 @@ Public Class Y12Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Jahresschatten eines Kamins erscheint auf der Zeichnung (DrawSchatten, wie UpdateRoofElemente ihn auf die
+    ''' Zeichenebene malt): vorher gab getDachRegion_cm Nothing, der Schnitt mit dem Dach warf, und kein Schatten wurde
+    ''' gemalt; die Schatten lagen zudem gespiegelt (Dach-cm zählen nach oben, die Zeichnung nach unten). Kamin
+    ''' 60 x 60 cm bei (650, 380) cm auf einem Dach von 8 m x 5 m, Standort 50° N: 60 cm nördlich des Kamins
+    ''' (680, 500) cm liegt Schatten, 60 cm südlich (680, 320) cm nicht (die Sonne steht im Süden).
+    ''' </summary>
+    <Fact>
+    Public Sub Jahresschatten_WirdNoerdlichDesKaminsGezeichnet()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
+            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
+            ModPVscout.g_projekt.Standort.ZeitZone = 1
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 650, 380, 0.6D, 0.6D, 0, 1.5D, 0))
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                GetType(GUI.PVGenerator.UserMenuDachzeichnung).GetMethod("menuItemJahresschatten_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(menue, New Object() {Nothing, EventArgs.Empty})
+
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim punkte As PointF() = {New PointF(680, 500), New PointF(680, 320)}
+                elemente.GetTransformationsMatrix().TransformPoints(punkte)
+                Using bild As New Bitmap(1000, 1000)
+                    Using grafik As Graphics = Graphics.FromImage(bild)
+                        elemente.DrawSchatten(grafik, seite.Roof1.SchattenIndex)
+                    End Using
+                    Assert.NotEqual(0, bild.GetPixel(CInt(punkte(0).X), CInt(punkte(0).Y)).A)
+                    Assert.Equal(0, bild.GetPixel(CInt(punkte(1).X), CInt(punkte(1).Y)).A)
+                End Using
+            End Using
+        End Using
+    End Sub
+
 End Class

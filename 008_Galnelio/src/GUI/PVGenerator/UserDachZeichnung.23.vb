@@ -1,4 +1,4 @@
-﻿Imports Galnelio.Controls
+Imports Galnelio.Controls
 Imports PVscout.Gestellsystem
 
 Namespace GUI.PVGenerator

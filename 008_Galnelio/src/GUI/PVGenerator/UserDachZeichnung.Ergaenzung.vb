@@ -1,4 +1,4 @@
-﻿Namespace GUI.PVGenerator
+Namespace GUI.PVGenerator
 Partial Class UserDachZeichnung
 
     ''' <summary>

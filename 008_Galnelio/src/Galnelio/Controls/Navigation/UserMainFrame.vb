@@ -1,4 +1,4 @@
-﻿Imports Galnelio.Sprache
+Imports Galnelio.Sprache
 Imports Galnelio.Navigation
 
 Namespace Galnelio.Controls.Navigation
