@@ -222,6 +222,18 @@ Partial Public Class UserGeneratorDaten
     ''' Die Auswahl der maximalen Modulreihenzahl (schreibeWerteAufGui wählt darin den gespeicherten Wert als Text, sonst
     ''' den ersten Eintrag): die Reihenzahlen 1 bis 10.
     ''' </summary>
+    Private Shared Function dachartBild(ByVal p_Name As String) As System.Drawing.Bitmap
+        ' Platzhalter (die Bilder der Dacharten liegen nicht vor): ein helles Feld mit dem Namen der Dachart.
+        Dim bild As New System.Drawing.Bitmap(48, 48)
+        ' Mono gives a new bitmap the resolution 0, which getSchwarzWeisBild cannot copy (GDI+ InvalidParameter).
+        bild.SetResolution(96.0F, 96.0F)
+        Using grafik As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bild), schrift As New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 7.0F)
+            grafik.Clear(System.Drawing.Color.White)
+            grafik.DrawString(p_Name, schrift, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(0, 16, 48, 16), New System.Drawing.StringFormat() With {.Alignment = System.Drawing.StringAlignment.Center})
+        End Using
+        Return bild
+    End Function
+
     Private Sub fuelleMaxModulreihenzahl()
         cmbMaxModulreihenzahl.Items.Clear()
         For l_Reihen As Integer = 1 To 10

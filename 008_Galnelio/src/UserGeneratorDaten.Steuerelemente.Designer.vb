@@ -323,7 +323,13 @@
         ' page's container, choosing the mounting unchecked the roof type), shown in a row at the top of the page.
         Me.pnlDacharten = New System.Windows.Forms.FlowLayoutPanel() With {.Name = "pnlDacharten", .Dock = System.Windows.Forms.DockStyle.Top, .AutoSize = True}
         Me.pnlDacharten.Controls.AddRange(New System.Windows.Forms.Control() {Me.rbpSatteldach, Me.rbpPultdach, Me.rbpWalmdach, Me.rbpSchleppdach, Me.rbpKrueppelwalmdach, Me.rbpFlachdach, Me.rbpDreieckdach})
+        For Each dachart As KeyValuePair(Of Galnelio.Controls.RadioButton.RadioButtonPicture, String) In New Dictionary(Of Galnelio.Controls.RadioButton.RadioButtonPicture, String) From {
+                {Me.rbpSatteldach, "Sattel"}, {Me.rbpPultdach, "Pult"}, {Me.rbpWalmdach, "Walm"}, {Me.rbpSchleppdach, "Schlepp"},
+                {Me.rbpKrueppelwalmdach, "Krüppel"}, {Me.rbpFlachdach, "Flach"}, {Me.rbpDreieckdach, "Dreieck"}}
+            dachart.Key.Image = dachartBild(dachart.Value)
+        Next
         Me.Controls.Add(Me.pnlDacharten)
+        Me.pnlDacharten.BringToFront()
     End Sub
 
 End Class
