@@ -132,13 +132,15 @@ Namespace Controls
 
         ''' <summary>
         ''' Scales the points in cm to the drawing; the bounding rectangle of the scaled points gives
-        ''' location and size.
+        ''' location and size. The points count upwards from the roof's lower left, the drawing
+        ''' downwards from its top: like the roof points, y is taken from the roof's Origin_cm.
         ''' </summary>
         Public Overrides Sub scaleObject(ByVal factorX As Single, ByVal factorY As Single, ByVal offsetx As Single, ByVal offsetY As Single)
             If Me.m_PointsInCM Is Nothing Then Return
+            Dim ursprungY_cm As Single = If(Me.parentRoofElemente IsNot Nothing, Me.parentRoofElemente.Origin_cm.Y, 0.0F)
             Dim points(Me.m_PointsInCM.Length - 1) As System.Drawing.Point
             For i As Integer = 0 To Me.m_PointsInCM.Length - 1
-                points(i) = New System.Drawing.Point(CInt(Me.m_PointsInCM(i).X * factorX + offsetx), CInt(Me.m_PointsInCM(i).Y * factorY + offsetY))
+                points(i) = New System.Drawing.Point(CInt(Me.m_PointsInCM(i).X * factorX + offsetx), CInt((ursprungY_cm - Me.m_PointsInCM(i).Y) * factorY + offsetY))
             Next
             Me.m_Points = points
             Dim rect As Rectangle = Me.GetRectangle()
