@@ -130,8 +130,9 @@ Partial Public Class RoofElemente
     Public Sub DrawStoerobjekte(ByRef p_Graphic As Graphics)
         If m_ListeStoerObjekte IsNot Nothing Then
             For i As Integer = 0 To m_ListeStoerObjekte.Count - 1
-                If m_ListeStoerObjekte(i).Bild IsNot Nothing Then
-                    p_Graphic.DrawImage(m_ListeStoerObjekte(i).Bild, New Point(m_ListeStoerObjekte(i).Location.X + parentRoof.RoofFrame.AutoScrollPosition.X, m_ListeStoerObjekte(i).Location.Y + parentRoof.RoofFrame.AutoScrollPosition.Y))
+                ' The obstacle's picture as updateImage composes it (setImage): its Bild fitted into its outline, or the outline filled.
+                If m_ListeStoerObjekte(i).getImage() IsNot Nothing Then
+                    p_Graphic.DrawImage(m_ListeStoerObjekte(i).getImage(), New Point(m_ListeStoerObjekte(i).Location.X + parentRoof.RoofFrame.AutoScrollPosition.X, m_ListeStoerObjekte(i).Location.Y + parentRoof.RoofFrame.AutoScrollPosition.Y))
                 End If
             Next
         End If

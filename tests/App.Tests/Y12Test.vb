@@ -76,8 +76,8 @@ Public Class Y12Test
     End Sub
 
     ''' <summary>
-    ''' Der Jahresschatten eines Kamins erscheint auf der Zeichnung (DrawSchatten, wie UpdateRoofElemente ihn auf die
-    ''' Zeichenebene malt): vorher gab getDachRegion_cm Nothing, der Schnitt mit dem Dach warf, und kein Schatten wurde
+    ''' Der Jahresschatten eines Kamins und der Kamin erscheinen auf der Zeichnung (DrawSchatten und DrawStoerobjekte, wie
+    ''' UpdateRoofElemente sie auf die Zeichenebene malt; den Kamin malte nichts): vorher gab getDachRegion_cm Nothing, der Schnitt mit dem Dach warf, und kein Schatten wurde
     ''' gemalt; Schatten und Kamin lagen zudem gespiegelt (Dach-cm zählen nach oben, die Zeichnung nach unten). Kamin
     ''' 60 x 60 cm bei (650, 380) cm auf einem Dach von 8 m x 5 m, Standort 50° N: 60 cm nördlich des Kamins
     ''' (680, 500) cm liegt Schatten, 60 cm südlich (680, 320) cm nicht (die Sonne steht im Süden).
@@ -110,15 +110,18 @@ Public Class Y12Test
                 Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
                 ' Punkte 0/1: nördlich/südlich des Kamins; Punkt 2: seine linke obere Ecke (650, 380 + 60) cm, wo
                 ' sein Bild auf der Zeichnung beginnt (vorher lag es an der Waagerechten gespiegelt, bei y 380 statt 60)
-                Dim punkte As PointF() = {New PointF(680, 500), New PointF(680, 320), New PointF(650, 440)}
+                Dim punkte As PointF() = {New PointF(680, 500), New PointF(680, 320), New PointF(650, 440), New PointF(680, 410)}
                 elemente.GetTransformationsMatrix().TransformPoints(punkte)
                 Assert.Equal(Point.Round(punkte(2)), elemente.ListeStoerObjekte(0).Location)
                 Using bild As New Bitmap(1000, 1000)
                     Using grafik As Graphics = Graphics.FromImage(bild)
                         elemente.DrawSchatten(grafik, seite.Roof1.SchattenIndex)
+                        elemente.DrawStoerobjekte(grafik)
                     End Using
                     Assert.NotEqual(0, bild.GetPixel(CInt(punkte(0).X), CInt(punkte(0).Y)).A)
                     Assert.Equal(0, bild.GetPixel(CInt(punkte(1).X), CInt(punkte(1).Y)).A)
+                    ' der Kamin selbst (ohne Bild: seine Fläche braun) in seiner Mitte (680, 410) cm
+                    Assert.Equal(Color.Brown.ToArgb(), bild.GetPixel(CInt(punkte(3).X), CInt(punkte(3).Y)).ToArgb())
                 End Using
             End Using
         End Using

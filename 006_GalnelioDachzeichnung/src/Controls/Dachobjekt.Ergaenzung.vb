@@ -212,9 +212,14 @@ Partial Class Dachobjekt
 
     ' The obstacle's corners on the drawing and in cm.
 
+    ''' <summary>
+    ''' The corners within the obstacle's own picture (its drawing corners less its Location): UpdateRegion builds from them
+    ''' the region that updateImage fills in a bitmap of the obstacle's size.
+    ''' </summary>
     Public ReadOnly Property GetRealPosition As Point()
         Get
-            Return Me.ObjectPoints
+            If Me.ObjectPoints Is Nothing Then Return Nothing
+            Return Me.ObjectPoints.Select(Function(p) New Point(p.X - Me.Location.X, p.Y - Me.Location.Y)).ToArray()
         End Get
     End Property
 
