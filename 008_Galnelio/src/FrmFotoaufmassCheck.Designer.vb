@@ -27,8 +27,8 @@ Partial Class FrmFotoaufmassCheck
         Me.labSparrenAbstand = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.labDachkonstruktion = New Galnelio.Controls.LabelLanguage()
         Me.ComboDachkonstruktion = New Galnelio.Controls.ComboBox()
-        Me.labAusrichtung = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-        Me.labDachNeigung = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.labAusrichtung = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
+        Me.labDachNeigung = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
         Me.SuspendLayout()
         '
         'buFrmBaseOk
@@ -189,6 +189,6 @@ Partial Class FrmFotoaufmassCheck
     Friend WithEvents labSparrenAbstand As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents labDachkonstruktion As Galnelio.Controls.LabelLanguage
     Friend WithEvents ComboDachkonstruktion As Galnelio.Controls.ComboBox
-    Friend WithEvents labAusrichtung As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents labDachNeigung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents labAusrichtung As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
+    Friend WithEvents labDachNeigung As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
 End Class

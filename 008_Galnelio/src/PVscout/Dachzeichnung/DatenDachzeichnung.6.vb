@@ -19,7 +19,7 @@ Namespace PVscout.Dachzeichnung
         Friend Shared Sub SetzeRahmenhoehe(ByVal modul As Object, ByVal wert As System.Decimal)
             ' Throws InvalidCastException unless modul is a PVModul; Nothing raises
             ' NullReferenceException.
-            DirectCast(modul, PVModul).Rahmenhoehe_mm = wert
+            DirectCast(modul, Galnelio.Artikel.PVModul).Dicke_mm = wert
         End Sub
 
     End Class
