@@ -113,7 +113,7 @@ Partial Public Class UserFilterPVModule
 
         ' Converts the Von field into the unit just picked on the Bis field, so both width bounds
         ' are entered in the same unit.
-        Call Converter.LengthToOtherLength(Me.tbBreiteVon, Me.tbBreiteBis.Unit, False)
+        Me.tbBreiteVon.setDisplayUnit(Me.tbBreiteBis.getDisplayUnit(), False)
 
     End Sub
     
@@ -121,7 +121,7 @@ Partial Public Class UserFilterPVModule
 
         ' Same as for width: the Von length field follows the Bis field's unit, so both bounds are
         ' compared in one unit.
-        Call Converter.LengthToOtherLength(Me.tbLaengeVon, Me.tbLaengeBis.Unit, False)
+        Me.tbLaengeVon.setDisplayUnit(Me.tbLaengeBis.getDisplayUnit(), False)
 
     End Sub
     
