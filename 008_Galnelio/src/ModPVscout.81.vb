@@ -206,7 +206,7 @@ Partial Module ModPVscout
     End Function
 
     Friend Function GetKabelstreckeMitPosIndex(ByVal b As Object, ByVal c As Integer) As Object
-        Return DirectCast(b, Galnelio.Auslegung.Verkabelung.StreckeList).getkabelstreckeMitPosindex(c)
+        Return DirectCast(b, Galnelio.Auslegung.Verkabelung.StreckeList).getKabelstrecke(c)
     End Function
 
     Friend Function GetIStreckeStreckenTyp(ByVal b) As Object
@@ -218,7 +218,7 @@ Partial Module ModPVscout
     End Function
 
     Friend Function GetKabelStreckenListen(ByVal b) As Object
-        Return DirectCast(b, Galnelio.Auslegung.Verkabelung.StreckeList).getKabelStreckenListen()
+        Return DirectCast(b, Galnelio.Auslegung.Verkabelung.StreckeList).ToArray()
     End Function
 
     Friend Function CallAddStrecke(ByVal b, ByVal c) As Boolean
@@ -298,7 +298,7 @@ Partial Module ModPVscout
     End Function
 
     Friend Function GetAnschlussklemmenListe(ByVal b) As Object
-        Return DirectCast(b, Galnelio.Auslegung.Anschlussklemme.DataList).getAnschlussklemmen()
+        Return DirectCast(b, Galnelio.Auslegung.Anschlussklemme.DataList).ArrAnschlussklemmen
     End Function
 
     Friend Function GetAnschlussklemmeAnzStrings(ByVal b) As Integer

@@ -170,4 +170,17 @@ Partial Public Module ModPVscout
         Return Galnelio.Helper.XML.Serialisation(Of T).startSerialize(p_Pfad, p_Objekt, p_Typ, p_boOverwrite)
     End Function
 
+    ''' <summary>
+    ''' Ob die Stufe einen Modulverteiler hat (ModPVscout.81): wie die Auslegungsseite (UserAuslegung.4)
+    ''' prüft, die Stufe besteht und hält mindestens einen Artikel.
+    ''' </summary>
+    Friend Function modulverteilerExist(ByVal p_Stufe As Galnelio.Auslegung.Stufe.Modulverteiler) As Boolean
+        Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
+    End Function
+
+    ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>
+    Friend Function freischalterExist(ByVal p_Stufe As Galnelio.Auslegung.Stufe.Freischalter) As Boolean
+        Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
+    End Function
+
 End Module

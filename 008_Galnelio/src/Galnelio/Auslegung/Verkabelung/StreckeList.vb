@@ -50,9 +50,11 @@ Namespace Galnelio.Auslegung.Verkabelung
             Return Strecken
         End Function
 
-        Public Sub addStrecke(ByVal p_Strecke As IStrecke)
+        ''' <summary>Hängt die Strecke an; immer True (wie KabelStreckeListe.addStrecke, ModPVscout.81 gibt es weiter).</summary>
+        Public Function addStrecke(ByVal p_Strecke As IStrecke) As Boolean
             Strecken.Add(p_Strecke)
-        End Sub
+            Return True
+        End Function
 
         ' Die Strecken unter den Namen, unter denen die Verkabelungsmaske (FrmVerkabelung) sie liest.
         Public ReadOnly Property Count As Integer
