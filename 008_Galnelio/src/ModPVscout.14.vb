@@ -328,8 +328,8 @@ Partial Public Module ModPVscout
     End Sub
 
     ''' <summary>
-    ''' Works out one DXF file path per roof in the chosen folder and hands it to the roof. This
-    ''' method itself writes no file.
+    ''' Works out one DXF file path per roof in the chosen folder, hands it to the roof and writes
+    ''' the roof's DXF file there (CadExportDach).
     ''' </summary>
     Private Sub starteCADExport()
 
@@ -398,6 +398,7 @@ Partial Public Module ModPVscout
 
                     If validPath Then
                         f.Dach_setzeCADExportPfad(_spaltenkopf)
+                        CadExportDach(f, _spaltenkopf)
                     End If
 
                 Next

@@ -13,7 +13,7 @@ Public Class Y12bTest
     ''' </summary>
     <Fact>
     Public Sub CadExport_SchreibtDieDachkonturInMetern()
-        ' Die Ecken, wie die Zeichnung sie dem Dach gibt (RoofElemente.42): je Ecke ihr Punkt in Metern.
+        ' Die Ecken, wie das Dach sie hält (RoofPoint: je Ecke ihr Punkt in Metern von links unten).
         Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
         daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint)
         For Each ecke As PointF In {New PointF(0, 0), New PointF(1.8F, 0), New PointF(1.8F, 1.1F), New PointF(0, 1.1F)}
