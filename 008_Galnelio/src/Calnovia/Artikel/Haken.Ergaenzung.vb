@@ -1,0 +1,33 @@
+Namespace Calnovia.Artikel
+    Partial Public Class Haken
+
+        ''' <summary>
+        ''' Written from its caller ModDatenbankCalnovia.3 (export_CalnoviaArtikel, the third column of
+        ''' the hook rows): the roof coverings this hook fits, as the text keys of those coverings whose
+        ''' fixing is the hook's own getBefestigungsmittel, joined by ",". A covering maps to its fixing
+        ''' as the hook choice does (Dachhaken step: BIBERSCHWANZ, BITUMEN, BLECHFALZ and KALZIPDACH to
+        ''' the seam clamp, MOENCH_NONNE, SCHIEFER, TEGALIT, TRAPEZBLECH, WELLETERNIT to ETERNIT_WELLBLECH,
+        ''' the roof tile to ZIEGEL).
+        ''' </summary>
+        Public Function verfuegbareEindeckungen() As String
+            Dim bm As Calnovia.Typ.Befestigungsmittel = Me.getBefestigungsmittel()
+            Dim zuordnung As New List(Of KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)) From {
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Calnovia.Typ.Befestigungsmittel.ZIEGEL),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ, Calnovia.Typ.Befestigungsmittel.BIBERSCHWANZ),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.BITUMEN, Calnovia.Typ.Befestigungsmittel.BITUMEN),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.BLECHFALZ, Calnovia.Typ.Befestigungsmittel.BLECHFALZKLEMME),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.KALZIPDACH, Calnovia.Typ.Befestigungsmittel.BLECHFALZKLEMME),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.MOENCH_NONNE, Calnovia.Typ.Befestigungsmittel.MOENCH_NONNE),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.SCHIEFER, Calnovia.Typ.Befestigungsmittel.SCHIEFER),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.TEGALIT, Calnovia.Typ.Befestigungsmittel.TEGALIT),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.TRAPEZBLECH, Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH),
+                New KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel)(Galnelio.Typ.Dacheindeckung.WELLETERNIT, Calnovia.Typ.Befestigungsmittel.ETERNIT_WELLBLECH)}
+            Dim eindeckungen As New List(Of String)
+            For Each paar As KeyValuePair(Of Galnelio.Typ.Dacheindeckung, Calnovia.Typ.Befestigungsmittel) In zuordnung
+                If paar.Value = bm Then eindeckungen.Add(paar.Key.TextKey)
+            Next
+            Return String.Join(",", eindeckungen)
+        End Function
+
+    End Class
+End Namespace
