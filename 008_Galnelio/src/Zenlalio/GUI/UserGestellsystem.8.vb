@@ -24,7 +24,7 @@ Partial Public Class UserGestellsystem
     ''' </summary>
     Private Sub comboKlemmsystem_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
 
-        Dim selectedSystem As Klemmsystem = comboKlemmsystem.GetCurrentEnumItem()
+        Dim selectedSystem As Klemmsystem = comboKlemmsystem.SelectedEnumValue
         ' bmp stays Nothing for any Klemmsystem value not listed below, which leads to the hiding
         ' branch.
         Dim bmp As Bitmap = Nothing

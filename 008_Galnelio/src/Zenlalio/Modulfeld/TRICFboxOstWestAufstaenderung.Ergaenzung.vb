@@ -45,6 +45,32 @@ Namespace Zenlalio.Modulfeld
             Return p_Wert >= p_Von AndAlso p_Wert <= p_Bis
         End Function
 
+        ''' <summary>
+        ''' Trägt den Bereich für die Modulposition in die Übersicht der Bereiche ein; eine dort schon
+        ''' vermerkte Modul-ID bleibt erhalten (-1, wenn noch keine vermerkt ist).
+        ''' </summary>
+        Private Sub SetzeBereich(ByVal p_Koordinate As Point, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulID As Integer = -1
+            If UebersichtBereiche IsNot Nothing AndAlso UebersichtBereiche.ContainsKey(p_Koordinate) Then
+                modulID = UebersichtBereiche(p_Koordinate).Item2
+            End If
+            setzeDatenInUebersichtBereiche(p_Koordinate, p_Bereich, modulID)
+        End Sub
+
+        ''' <summary>
+        ''' Setzt den Bereich (Eck, Rand, Stör) eines TRICF-Moduls; andere Module tragen keinen Bereich.
+        ''' </summary>
+        Private Sub SetzeModulDerart(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulTRICF As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(p_Modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
+        End Sub
+
+        ''' <summary>Zustand der Nachbarsuche (fh): Suchfenster nach rechts (anp) und nach oben/unten (anq), in mm.</summary>
+        Partial Friend Class fg
+            Public anp As Double
+            Public anq As Double
+        End Class
+
     End Class
 
 End Namespace

@@ -32,12 +32,12 @@ Namespace Zenlalio.Modulfeld
             Dim einheitUnten As GeneratorEinheitControl
             Dim statusUnten As Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
 
-            p_AusgangsEinheit.PruefIndex = -1
+            p_AusgangsEinheit.AbstandsGruppe = -1
 
             ' Every module of the unit is set to Bereich.Normal on each call, before any side is
             ' checked.
             For Each modul In p_AusgangsEinheit.PV_Module
-                SetzeStatusAbstand(modul.StatusAbstand, BasisGestellZenlalio.Bereich.Normal)
+                SetzeBereich(modul.Position, BasisGestellZenlalio.Bereich.Normal)
             Next
 
             '# Links prüfen

@@ -13,6 +13,18 @@ Namespace Zenlalio.Modulfeld
             r_roofElemente.ListeSchienen.AddRange(Me.Schienen)
         End Sub
 
+        ''' <summary>
+        ''' Trägt den Bereich für die Modulposition in die Übersicht der Bereiche ein (wie beim TRICF box
+        ''' Ost/West); eine dort schon vermerkte Modul-ID bleibt erhalten (-1, wenn noch keine vermerkt ist).
+        ''' </summary>
+        Private Sub SetzeBereich(ByVal p_Koordinate As Point, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulID As Integer = -1
+            If UebersichtBereiche IsNot Nothing AndAlso UebersichtBereiche.ContainsKey(p_Koordinate) Then
+                modulID = UebersichtBereiche(p_Koordinate).Item2
+            End If
+            setzeDatenInUebersichtBereiche(p_Koordinate, p_Bereich, modulID)
+        End Sub
+
     End Class
 
 End Namespace

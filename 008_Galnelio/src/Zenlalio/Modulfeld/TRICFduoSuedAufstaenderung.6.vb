@@ -124,7 +124,7 @@ Namespace Zenlalio.Modulfeld
                     End If
 
                     position = New Point(pvmTF.Modulfelddaten.IndexSpalte, pvmTF.Modulfelddaten.IndexReihe)
-                    GesondertenBereichEintragen(position, pvmTF.GesonderterBereich, pvmTF.IDfuerGesonderteBehandlung)
+                    setzeDatenInUebersichtBereiche(position, pvmTF.GesonderterBereich, pvmTF.IDfuerGesonderteBehandlung)
                 Next
             Next
 
