@@ -109,7 +109,7 @@ Public Module ModImportPreise
         Try
             ' Hier prüfen wir ob die derzeitig vorhandenen Preise / Verfügbarkeiten auch vorhanden sind.
 
-            Dim l_alleArtikel As List(Of Artikel) = getAlleLANDANEXArtikel()
+            Dim l_alleArtikel As List(Of Galnelio.Artikel.Artikel) = getAlleLANDANEXArtikel()
             Dim alDbPreise As List(Of Galnelio.DbPreise) = ModPVscout.getDbPreiseDatabase()
             Dim alVerfuegbarkeiten As List(Of Galnelio.Verfuegbarkeit) = ModPVscout.getVerfuegbarkeitDatabase()
 
@@ -117,7 +117,7 @@ Public Module ModImportPreise
 
             ' Fehler bei Artikel ohne Preise
             ' wir gehen erst mal durch alle Artikel und prüfen ob für jeden Preise hinterlegt sind
-            For Each l_artikel As Artikel In l_alleArtikel
+            For Each l_artikel As Galnelio.Artikel.Artikel In l_alleArtikel
 
                 If getDbPreiseAusDB(l_artikel.Artikelnummer) Is Nothing Then
                     Call alErrors.Add(l_artikel.Artikelnummer & " " & l_artikel.Hersteller & " " & l_artikel.getBeschreibung1() & " hat keine Preise")
@@ -138,7 +138,7 @@ Public Module ModImportPreise
 
                 Dim isArtikelInDerListeVorhanden = False
 
-                For Each l_artikel As Artikel In l_alleArtikel
+                For Each l_artikel As Galnelio.Artikel.Artikel In l_alleArtikel
                     If l_artikel.Artikelnummer = dbPreis.Artikelnummer Then
                         isArtikelInDerListeVorhanden = True
                     End If
@@ -161,9 +161,9 @@ Public Module ModImportPreise
     ''' <summary>
     ''' Duplicates across the five categories are kept.
     ''' </summary>
-    Public Function getAlleLANDANEXArtikel() As List(Of Artikel)
+    Public Function getAlleLANDANEXArtikel() As List(Of Galnelio.Artikel.Artikel)
 
-        Dim l_listAllArtikel As New List(Of Artikel)
+        Dim l_listAllArtikel As New List(Of Galnelio.Artikel.Artikel)
         l_listAllArtikel.AddRange(LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken())
         l_listAllArtikel.AddRange(LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen())
         l_listAllArtikel.AddRange(LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchiene())

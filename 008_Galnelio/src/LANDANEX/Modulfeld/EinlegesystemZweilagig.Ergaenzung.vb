@@ -105,6 +105,30 @@ Namespace LANDANEX.Modulfeld
             End Get
         End Property
 
+        ''' <summary>
+        ''' Auswahl der Module, über die eine Grundträgerschiene bei hochkant liegenden Modulen läuft:
+        ''' die Schiene steht senkrecht an der Stelle reihenverbindungOberkante_cm (x, in cm), ein Modul
+        ''' trägt sie, wenn es diese Stelle waagrecht überdeckt.
+        ''' </summary>
+        Private Class VariablenHochkant
+            Public reihenverbindungOberkante_cm As Single
+
+            Public Function selectionCriteriaSearchFirstHorizontalNeighbour(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Boolean
+                Return p_Modul.Left_cm <= reihenverbindungOberkante_cm AndAlso p_Modul.Right_cm >= reihenverbindungOberkante_cm
+            End Function
+        End Class
+
+        ''' <summary>
+        ''' Wie VariablenHochkant für quer liegende Module: die Schiene läuft waagrecht an der Stelle
+        ''' reihenverbindungLinks_cm (y, in cm), ein Modul trägt sie, wenn es diese Stelle senkrecht überdeckt.
+        ''' </summary>
+        Private Class VariablenQuer
+            Public reihenverbindungLinks_cm As Single
+
+            Public Function selectionCriteriaSearchFirstVerticalNeighbour(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Boolean
+                Return p_Modul.Top_cm <= reihenverbindungLinks_cm AndAlso p_Modul.Bottom_cm >= reihenverbindungLinks_cm
+            End Function
+        End Class
     End Class
 
 End Namespace

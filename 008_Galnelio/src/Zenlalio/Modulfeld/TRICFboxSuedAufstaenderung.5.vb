@@ -21,7 +21,7 @@ Namespace Zenlalio.Modulfeld
 		Private Function PruefeUndSetzeRandBereichErsterDurchlauf(ByVal p_pvm As PVModulTRICF, ByVal p_Modulfeldaten As BasisGestellZenlalio.Modulfelddaten) As Boolean
 			Dim laufmodulist_rand As Boolean = False
 
-			'Spalten-  und Reihenindex an LöschenAufstaenderung  übergeben 
+			'Spalten-  und Reihenindex an setzeDatenInUebersichtBereiche übergeben 
 			Dim indexposition As New Point(p_Modulfeldaten.IndexSpalte, p_Modulfeldaten.IndexReihe)
 
 			If p_pvm.Bereich = BasisGestellZenlalio.Bereich.Eck Then
@@ -39,7 +39,7 @@ Namespace Zenlalio.Modulfeld
 					'Aufstaenderung an Position laufmodul zuweisen
 					p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
 					laufmodulist_rand = True
-					LoeschenAufstaenderung(indexposition, p_pvm.Bereich, p_pvm.ID)
+					setzeDatenInUebersichtBereiche(indexposition, p_pvm.Bereich, p_pvm.ID)
 
 				Else
 
@@ -53,7 +53,7 @@ Namespace Zenlalio.Modulfeld
 
 						p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
 						laufmodulist_rand = True
-						LoeschenAufstaenderung(indexposition, p_pvm.Bereich, p_pvm.ID)
+						setzeDatenInUebersichtBereiche(indexposition, p_pvm.Bereich, p_pvm.ID)
 
 						' The nearest module below is only marked if it is a PVModulTRICF. Its
 						' supports are cleared with this module's index position.
@@ -61,7 +61,7 @@ Namespace Zenlalio.Modulfeld
 							If TypeOf pvModuleUnten(0) Is PVModulTRICF Then
 								Dim pvm_unten = DirectCast(pvModuleUnten(0), PVModulTRICF)
 								pvm_unten.Bereich = BasisGestellZenlalio.Bereich.Rand
-								LoeschenAufstaenderung(indexposition, pvm_unten.Bereich, pvm_unten.ID)
+								setzeDatenInUebersichtBereiche(indexposition, pvm_unten.Bereich, pvm_unten.ID)
 							End If
 						End If
 
@@ -69,13 +69,13 @@ Namespace Zenlalio.Modulfeld
 
 						p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
 						laufmodulist_rand = True
-						LoeschenAufstaenderung(indexposition, p_pvm.Bereich, p_pvm.ID)
+						setzeDatenInUebersichtBereiche(indexposition, p_pvm.Bereich, p_pvm.ID)
 
 						If pvModuleOben.Count > 0 Then
 							If TypeOf pvModuleOben(0) Is PVModulTRICF Then
 								Dim pvm_oben = DirectCast(pvModuleOben(0), PVModulTRICF)
 								pvm_oben.Bereich = BasisGestellZenlalio.Bereich.Rand
-								LoeschenAufstaenderung(indexposition, pvm_oben.Bereich, pvm_oben.ID)
+								setzeDatenInUebersichtBereiche(indexposition, pvm_oben.Bereich, pvm_oben.ID)
 							End If
 						End If
 
@@ -111,7 +111,7 @@ Namespace Zenlalio.Modulfeld
 				'Modul liegt zwischen zwei Randmodulen
 				p_pvm.Bereich = BasisGestellZenlalio.Bereich.Rand
 				laufmodul_ist_rand = True
-				LoeschenAufstaenderung(indexposition, p_pvm.Bereich, p_pvm.ID)
+				setzeDatenInUebersichtBereiche(indexposition, p_pvm.Bereich, p_pvm.ID)
 
 			End If
 

@@ -62,11 +62,11 @@ Partial Public Class TRICFduoOstWestAufstaenderung
                     ' The three matrices are disjoint by construction, so at most one branch can
                     ' match. A module found in none of them gets no zone entry.
                     If _Matrix_Gelber_Eckbereich.ContainsKey(_ModulfeldDaten.IndexReihe) AndAlso _Matrix_Gelber_Eckbereich(_ModulfeldDaten.IndexReihe).Contains(_ModulfeldDaten.IndexSpalte) Then
-                        Me.ZugehoerigenEckbereichEintragen(_Modul.ToGeneratorEinheitControl, Bereich.Eck)
+                        Me.SetzeModulDerart(_Modul, Bereich.Eck)
                     ElseIf _Matrix_Blauber_Eckbereich.ContainsKey(_ModulfeldDaten.IndexReihe) AndAlso _Matrix_Blauber_Eckbereich(_ModulfeldDaten.IndexReihe).Contains(_ModulfeldDaten.IndexSpalte) Then
-                        Me.ZugehoerigenEckbereichEintragen(_Modul.ToGeneratorEinheitControl, Bereich.Rand)
+                        Me.SetzeModulDerart(_Modul, Bereich.Rand)
                     ElseIf _Matrix_Roter_Randbereich.ContainsKey(_ModulfeldDaten.IndexReihe) AndAlso _Matrix_Roter_Randbereich(_ModulfeldDaten.IndexReihe).Contains(_ModulfeldDaten.IndexSpalte) Then
-                        Me.ZugehoerigenEckbereichEintragen(_Modul.ToGeneratorEinheitControl, Bereich.Stoer)
+                        Me.SetzeModulDerart(_Modul, Bereich.Stoer)
                     End If
                     _IteratorSpalte += 1
                 Next

@@ -25,6 +25,14 @@ Namespace Zenlalio.Modulfeld
             setzeDatenInUebersichtBereiche(p_Koordinate, p_Bereich, modulID)
         End Sub
 
+        ''' <summary>
+        ''' Setzt den Bereich (Eck, Rand, Stör) eines TRICF-Moduls, wie beim TRICF box Ost/West; andere Module tragen keinen Bereich.
+        ''' </summary>
+        Private Sub SetzeModulDerart(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulTRICF As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(p_Modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
+        End Sub
+
     End Class
 
 End Namespace
