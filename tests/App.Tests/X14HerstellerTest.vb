@@ -9,7 +9,7 @@ Imports Xunit
 Public Class X14HerstellerTest
 
     ''' <summary>Wählt den Hersteller vom Typ T im Rahmen für ein Ziegel-Satteldach 30°; gibt das System des Rahmens.</summary>
-    Private Shared Function Waehle(Of T As PVscout.Dachzeichnung.BaseGestellsystem)() As T
+    Friend Shared Function Waehle(Of T As PVscout.Dachzeichnung.BaseGestellsystem)() As T
         Dim vorherProjekt = ModPVscout.g_projekt
         Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
         Try
