@@ -147,7 +147,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
     End Function
 
     Public Sub setzeModulschienen()
-        Me.setzeModulschienen(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Me.Gestellsystem.getBreiteSchiene_m, Me.Gestellsystem.getAbstandSchieneHorizontal_m(False), Me.RoofElemente, Me.Skalierungsfaktor)
+        Me.setzeModulschienen(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.HorizontalAbstand_m(False), Me.RoofElemente, Me.Skalierungsfaktor)
     End Sub
 
     ''' <summary>
