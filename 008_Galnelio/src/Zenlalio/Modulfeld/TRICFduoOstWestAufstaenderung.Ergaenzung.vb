@@ -13,6 +13,26 @@ Namespace Zenlalio.Modulfeld
             r_roofElemente.ListeSchienen.AddRange(Me.Schienen)
         End Sub
 
+        ''' <summary>
+        ''' Trägt den Bereich für die Modulposition in die Übersicht der Bereiche ein (wie beim TRICF box
+        ''' Ost/West); eine dort schon vermerkte Modul-ID bleibt erhalten (-1, wenn noch keine vermerkt ist).
+        ''' </summary>
+        Private Sub SetzeBereich(ByVal p_Koordinate As Point, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulID As Integer = -1
+            If UebersichtBereiche IsNot Nothing AndAlso UebersichtBereiche.ContainsKey(p_Koordinate) Then
+                modulID = UebersichtBereiche(p_Koordinate).Item2
+            End If
+            setzeDatenInUebersichtBereiche(p_Koordinate, p_Bereich, modulID)
+        End Sub
+
+        ''' <summary>
+        ''' Setzt den Bereich (Eck, Rand, Stör) eines TRICF-Moduls, wie beim TRICF box Ost/West; andere Module tragen keinen Bereich.
+        ''' </summary>
+        Private Sub SetzeModulDerart(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Dim modulTRICF As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(p_Modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
+        End Sub
+
     End Class
 
 End Namespace
