@@ -132,7 +132,7 @@ Public MustInherit Class BasisGestell
 
     End Function
 
-    Public Function ReadXmlSelect(p_Reader As System.Xml.XmlReader) As Boolean Implements IGestellsystem.ReadXmlSelect
+    Public Function ReadXmlSelect(p_Reader As System.Xml.XmlReader) As Boolean
 
     End Function
 
