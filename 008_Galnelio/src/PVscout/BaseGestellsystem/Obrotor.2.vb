@@ -58,7 +58,7 @@ Partial Public Class Obrotor
 
                         Case "Bautenschutz"
                             'Check Elementtype
-                            Me.Bautenschutz = New obrotortyp.Bautenschutz
+                            Me.OptionBSMA = New obrotortyp.Bautenschutz
                             ' Keeps "Bautenschutz" so that its end tag stops the outer loop.
                             ele = p_reader.Name
                             p_reader.Read()
