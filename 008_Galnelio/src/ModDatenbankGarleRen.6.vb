@@ -8,7 +8,7 @@ Imports Galnelio.Web.ModWeb
 
 Partial Friend Module ModDatenbankGarleRen
 
-    Public Function importGarlerenArtikel(ByVal p_nurArtikel As Boolean, ByVal p_Filename As Object, ByVal p_funcStopp As Object, ByRef p_funcPerform As delegateProgressbarPerform) As Boolean
+    Public Function importGarlerenArtikel(ByVal p_nurArtikel As Boolean, ByVal p_Filename As Object, ByVal p_funcStopp As Object, ByRef p_funcPerform As FrmInternetUpdate.delegateProgressbarPerform) As Boolean
         Dim result As Boolean = False
         Dim importFileName As String
         Dim zeilen As List(Of String)

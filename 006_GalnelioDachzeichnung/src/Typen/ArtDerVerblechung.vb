@@ -34,4 +34,13 @@ Public Enum ArtDerVerblechung
     BBR_ICH_HABS_CLICK_TYP
     FFH
     VKF_28mm_Nr9
+    ' Written from their caller (ModDatenbankGarleRen.importGarlerenArtikel): the verge, ridge and eaves
+    ' flashings of the Garleren article import, by side.
+    OrtgangLinks
+    OrtgangMitte
+    OrtgangRechts
+    FirstLinks
+    FirstRechts
+    TraufeLinks
+    TraufeRechts
 End Enum

@@ -20,4 +20,10 @@ Public Enum BuegelVariante
     rechteSchraube
     niedrig
     flachbuegel
+    ' Written from their caller (ModDatenbankGarleRen.importGarlerenArtikel): the bracket variants of the
+    ' Garleren article import (Doppelt is doppelt above).
+    Standard
+    Einfach
+    Sonder
+    Verstaerkt
 End Enum
