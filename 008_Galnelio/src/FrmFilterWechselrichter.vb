@@ -8,7 +8,7 @@ Public Class FrmFilterWechselrichter
         InitializeComponent()
 
         ' Fügen Sie alle Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        Sprache.Sprache.LoadLanguage(Me)
+        Galnelio.Sprache.Sprache.setLanguage(Me.Controls)
         init()
     End Sub
 

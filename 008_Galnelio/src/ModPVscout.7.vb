@@ -61,7 +61,7 @@ Partial Public Module ModPVscout
             ' Needs ListMPPTracker to hold at least Eingangsphasen entries. The loop reads it
             ' without checking for Nothing.
             For iMPPT As Integer = 0 To wr.Eingangsphasen - 1
-                s &= wr.ListMPPTracker(iMPPT).IdcMax & ";"
+                s &= wr.ListMPPTracker(iMPPT).IdcMax_A & ";"
             Next
             ' Same separator handling as above. One tracker current per phase follows the total DC
             ' current.

@@ -530,7 +530,7 @@ Partial Public Class UserStrangverschaltung
     ''' </summary>
     <MethodImpl(MethodImplOptions.NoInlining)>
     Friend Shared Sub SetGeneratorMontageTextKey(target As Object, value As Object)
-        DirectCast(target, Galnelio.Dachzeichnung.Typ.GeneratorMontage).TextKey = DirectCast(value, String)
+        Call DirectCast(target, Galnelio.Dachzeichnung.Typ.GeneratorMontage).ToString() ' GeneratorMontage is an enum in 006 (its value's name is its text): it has no TextKey to set
     End Sub
 
     <MethodImpl(MethodImplOptions.NoInlining)>

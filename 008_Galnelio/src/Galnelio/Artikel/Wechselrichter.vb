@@ -366,15 +366,33 @@ Namespace Galnelio.Artikel
             End Get
         End Property
 
-        Public ReadOnly Property AnzahlStringEingaenge As Integer
+        ''' <summary>
+        ''' Stringeingänge laut Datenblatt (Spalte 76 des Wechselrichterimports); ohne Angabe die
+        ''' Summe der Anschlussklemmen der MPP-Tracker.
+        ''' </summary>
+        Public Property AnzahlStringEingaenge As Integer
+            Get
+                If m_AnzahlStringEingaenge > 0 Then Return m_AnzahlStringEingaenge
+                Return getAnzahlAnschlussklemmen()
+            End Get
+            Set(value As Integer)
+                m_AnzahlStringEingaenge = value
+            End Set
+        End Property
+        Private m_AnzahlStringEingaenge As Integer
+
+        Public ReadOnly Property AnzahlStrings As Integer
             Get
                 Return getAnzahlAnschlussklemmen()
             End Get
         End Property
 
-        Public ReadOnly Property AnzahlStrings As Integer
+        ''' <summary>
+        ''' Strings (Anschlussklemmen) des MPP-Trackers p_IndexMPPTracker, wie der CSV-Export (ModPVscout.7) sie je Tracker schreibt.
+        ''' </summary>
+        Public ReadOnly Property AnzahlStrings(ByVal p_IndexMPPTracker As Integer) As Integer
             Get
-                Return getAnzahlAnschlussklemmen()
+                Return getAnzahlAnschlussklemmen(p_IndexMPPTracker)
             End Get
         End Property
 
