@@ -29,7 +29,7 @@ Public Partial Module ModPVscout
         ' GesamtIndex ends as the position of the current combination. When it is not found, it
         ' equals the number of combinations.
         For Each aktuelleKombination In g_projekt.KombinationListe.getKombinationen
-            If Kombination.Data.Equals(g_projekt.Kombination.getKombination(0), aktuelleKombination) Then
+            If Galnelio.Auslegung.Kombination.Data.Equals(g_projekt.Kombination.getKombination(0), aktuelleKombination) Then
                 Exit For
             End If
             GesamtIndex += 1
@@ -47,11 +47,11 @@ Public Partial Module ModPVscout
             If Not kabelStreckenDatabase Is Nothing Then
                 kabelStreckenListe = New List(Of Strecke)
                 For Each kabelStrecke In kabelStreckenDatabase
-                    kabelStreckenListe.Add(CType(kabelStrecke, Strecke))
+                    kabelStreckenListe.Add(kabelStrecke.KonvertiereZuIStrecke())
                 Next
             End If
 
-            streckenArray = CType(p_kabelStreckenListe, StreckeList).getStrecken
+            streckenArray = CType(p_kabelStreckenListe, StreckeList).ToArray
             For i = 0 To streckenArray.Length - 1
                 gewaehltestrecke = CType(streckenArray(i), Strecke)
                 VerkabelungsStreckenlist.addStrecke(gewaehltestrecke)
@@ -99,7 +99,7 @@ Public Partial Module ModPVscout
         For Each Kombination In g_projekt.KombinationListe.getKombinationen
             If Galnelio.Auslegung.Kombination.Data.Equals(g_projekt.Kombination.getKombination(0), Kombination) Then
                 If g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung Is Nothing Then
-                    g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung = New Verkabelung.Data
+                    g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung = New Galnelio.Auslegung.Verkabelung.Data
                 End If
 
                 ' If a StreckeListeArr already exists, the new list is only appended. Otherwise a
@@ -110,7 +110,7 @@ Public Partial Module ModPVscout
 
                 g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStreckeListeArr = New StreckeListeArray
                 If g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung Is Nothing Then
-                    g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung = New Verkabelung.Data
+                    g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung = New Galnelio.Auslegung.Verkabelung.Data
                 End If
                 g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStreckeListeArr = New StreckeListeArray
                 Exit For
