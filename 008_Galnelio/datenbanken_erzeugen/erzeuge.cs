@@ -33,6 +33,7 @@ class Erzeuge
         ErzeugeWechselrichter(z);
         erzeugeLastgaenge(z);
         erzeugeCalnoviaUnterkonstruktion(z);
+        erzeugeKabelStrecken(z);
     }
 
     // x13 (issue 13): die zwei Windbleche der AluGrid-Aufständerung (10° und 15°), die die Tabelle
@@ -107,6 +108,9 @@ class Erzeuge
         w.EtaMax_Absolute = 0.975m;
         w.EtaEuro_Absolute = 0.965m;
         w.EtaEuro_pro = 96.5m;
+        // y17: DC-Klemmen für Leiter von 2,5 bis 6 mm² (die Kabelwahl der Verkabelung, ModPVscout.55, liest sie)
+        w.minEingangsquerschnitt_qmm = 2.5m;
+        w.maxEingangsquerschnitt_qmm = 6m;
         for (int i = 0; i < tracker; i++)
             w.ListMPPTracker.Add(new Galnelio.Datentypen.MPPTracker(1, 16m, pac * 1.1m / tracker, 20m, 160m, 800m, 160m, 800m, null));
         return w;
@@ -132,5 +136,29 @@ class Erzeuge
         jahr.ArrayLastprofil = new[] { lp };
         var liste = new List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets> { jahr };
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets>>.startSerialize(z, liste, XT.Binaer, false);
+    }
+
+    // y17 (issue 17): Solarkabel als Meterware (4, 6, 10, 16 mm², ohne Stecker), wie getKabelStreckenDatabase
+    // (ModPVscout.29) sie liest; Standardverkabelung und Kabelwahl (ModPVscout.53/.55) suchen Meterware ohne Stecker.
+    static void erzeugeKabelStrecken(string z)
+    {
+        var kabel = new List<PVscout.Artikel.KabelStrecke>();
+        foreach (decimal q in new[] { 4m, 6m, 10m, 16m })
+        {
+            var k = new PVscout.Artikel.KabelStrecke();
+            k.Artikelnummer = "SK-" + q.ToString(System.Globalization.CultureInfo.InvariantCulture);
+            k.Bezeichnung = "Solarkabel " + q.ToString(System.Globalization.CultureInfo.InvariantCulture) + " mm²";
+            k.Typ = k.Bezeichnung;
+            k.Hersteller = "Allgemein";
+            k.Aktiv = true;
+            k.ArtikelIstVerfuegbar = true;
+            k.Nennquerschnitt_mm2 = q;
+            k.Anschluss = Galnelio.Typ.Anschluss.UNBEKANNT;
+            k.Stecker = Galnelio.Typ.Stecker.UNBEKANNT;
+            k.StreckenTyp = Galnelio.Typ.Strecke.METERWARE;
+            k.EinfacheLaenge_m = 1.0;
+            kabel.Add(k);
+        }
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.KabelStrecke>>.startSerialize(z, kabel, XT.XML, false);
     }
 }

@@ -1,10 +1,17 @@
 Partial Public Class DaecherListe
 
-    ' Written from its callers (ModPVscout.47): the key under which a string of a roof stands in the sorted
-    ' string wiring of the combination (Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails). The
-    ' strings are numbered across all roofs (StrangNummerFortlaufend), so a string's number is its key on
-    ' every roof.
+    ' Written from its callers (ModPVscout.47): the key under which the modules of a roof stand in the sorted
+    ' string wiring of the combination (Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails keys it by
+    ' the terminals' InterneVerschaltungsIndex, one internal wiring per roof: 0 for the first roof). The caller
+    ' has just reset the roof's strings (its modules' string number is -1), so the key is the roof's place in
+    ' the list; a roof not in the list gives the string number as before.
     Public Function getStrangIndex(ByVal p_StringNummer As Integer, ByVal p_DachID As Integer) As Integer
+        ' m_Elemente, not Item/Count: those sort the list, and the caller is enumerating it.
+        If m_Elemente IsNot Nothing Then
+            For i As Integer = 0 To m_Elemente.Count - 1
+                If m_Elemente(i) IsNot Nothing AndAlso m_Elemente(i).ID = p_DachID Then Return i
+            Next
+        End If
         Return p_StringNummer
     End Function
 

@@ -181,7 +181,11 @@ Public Partial Module ModPVscout
 
         ' The same StreckeList object goes into both places, so later edits show up in both.
         g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStreckeListeArr.addStreckeliste(VerkabelungsStreckenlist)
-        g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStreckeListeArr.addStreckeliste(VerkabelungsStreckenlist)
+        ' The chosen combination is usually the list entry itself (SchreibeKombinationInProjektFrmMain takes the
+        ' alternatives page's entry); then the one array must not get the list twice.
+        If g_projekt.KombinationListe.getKombination(IndexListe) IsNot g_projekt.Kombination.getKombination(0) Then
+            g_projekt.KombinationListe.getKombination(IndexListe).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStreckeListeArr.addStreckeliste(VerkabelungsStreckenlist)
+        End If
 
     End Sub
 

@@ -648,6 +648,12 @@ Module ModPVscout
         Add_SchreibeProjektDatenAufGui(p_frmMain, New FrmMain.SchreibeProjektDatenAufGuiEventHandler(AddressOf g_dlgMain_UserProjekt_SchreibeWerteAufGui))
         Add_ProjektDatenZuKundenDaten(p_frmMain, New FrmMain.ProjektDatenZuKundenDatenEventHandler(AddressOf g_dlgMain_UserProjektdaten_ProjektDatenZuKundenDaten))
         AddHandler p_frmMain.DoHistoryNextFrmMain, AddressOf DoHistoryNextFrmMain
+        AddHandler p_frmMain.SchreibeKombinationInProjektFrmMain, AddressOf SchreibeKombinationInProjektFrmMain
+        Add_AuslegungsErgenisseVonProjektAufDieGuiFrmMain(p_frmMain, New FrmMain.AuslegungsErgenisseVonProjektAufDieGuiFrmMainEventHandler(AddressOf frmMain_schreibeKombinationAufGui))
+        Add_frmMain_VerkabelungVonProjektAufDieGui(p_frmMain, New FrmMain.frmMain_VerkabelungVonProjektAufDieGuiEventHandler(AddressOf frmMain_schreibeKombinationAufVerkabelungsGui))
+        Add_frmMain_SetzeDefaultVerkabelung(p_frmMain, New FrmMain.frmMain_SetzeDefaultVerkabelungEventHandler(AddressOf frmMain_userVerkabelung_setzteDefaultVerkabelung))
+        Add_frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank(p_frmMain, New FrmMain.frmMain_userVerkabelung_holeGueltigeKabelAusDatenbankEventHandler(AddressOf frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank_click))
+        Add_frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerte(p_frmMain, New FrmMain.frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerteEventHandler(AddressOf frmMain_userVerkabelung_SetzeKabelstreckeundBerechneWerte_change))
         AddHandler p_frmMain.DoHistoryPreFrmMain, AddressOf DoHistoryPreFrmMain
     End Sub
 

@@ -59,6 +59,12 @@ Partial Public Class Verschaltung : Implements System.Xml.Serialization.IXmlSeri
             End If
 
             .PVModul = Me.PVModul
+            ' Die Klemmen des Datensatzes tragen Modul, Neigung und Ausrichtung ihres Generators (die Auslegungszeile liest Klemme.Modul, die Verkabelung getNeigung/getAusrichtung je Klemme).
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In .Anschlussklemmenliste.ArrAnschlussklemmen
+                klemme.PVModul = Me.PVModul
+                klemme.Neigung = p_Neigung
+                klemme.Ausrichtung = p_Ausrichtung
+            Next
 
             .Wechselrichter = New Global.PVscout.Artikel.Wechselrichter
             .Wechselrichter = Me.Wechselrichter

@@ -213,7 +213,8 @@ Partial Public Class UserAuslegung
 
             ' Wenn Fronius dominiert: Strommeter-Warnung
 
-            If FroniusWRDominiert(Me.m_KombinationsList(Me.m_index)) Then
+            ' Without a design result (the project has no combination) there is no list to look at.
+            If Me.m_KombinationsList IsNot Nothing AndAlso FroniusWRDominiert(Me.m_KombinationsList(Me.m_index)) Then
                 ' This also runs when the list had no first entry, using whatever m_index holds.
                 Me.showStatusMonitorObjekt(Me.msg_FroniusStrom)
             Else

@@ -30,6 +30,10 @@ Partial Public Class UserAuslegung
         MyBase.New()
         InitializeComponent()
         legeErgebnisfelderAn()
+        ' Die Zeilen der Kombinationen haben die Größe, die ihr Designer ihnen gibt (UserAuslegungItem 700 x 225);
+        ' ungesetzt (0 x 0) scheitert das Zeichnen ihrer Bilder.
+        m_item_sizeX = 700
+        m_item_sizeY = 225
     End Sub
 
     ''' <summary>

@@ -32,9 +32,10 @@ Namespace Galnelio.Auslegung.Kombination
             Return m_listKombinationen(p_Index)
         End Function
 
+        ''' <summary>Wie getItem: Nothing außerhalb der Liste (die Übernahme einer Alternative vergleicht mit der Auswahl (0), die anfangs leer ist).</summary>
         Default Public ReadOnly Property Item(ByVal p_Index As Integer) As Data
             Get
-                Return m_listKombinationen(p_Index)
+                Return getItem(p_Index)
             End Get
         End Property
 

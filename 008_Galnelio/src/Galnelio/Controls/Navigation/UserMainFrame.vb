@@ -64,6 +64,7 @@ Partial Public Class UserMainFrame
             userVorschlagWRAuslegung1.AutoScrollMargin = New Size(0, 50)
             Me.Controls.Add(userVorschlagWRAuslegung1)
             Me.add("userVorschlagWRAuslegung1", userVorschlagWRAuslegung1)
+            p_frmMain.addHandlers(userVorschlagWRAuslegung1)
 
             userVorschlagWRAuslegungMitAkku2 = New GUI.PVSpeicher.UserPVSpeicherErgebnis(True)
             setzeStandardWerte(userVorschlagWRAuslegungMitAkku2, "userVorschlagWRAuslegungMitAkku2")
@@ -76,12 +77,14 @@ Partial Public Class UserMainFrame
             Me.Controls.Add(userVorschlagWRAuslegungAlternative1)
             userVorschlagWRAuslegungAlternative1.AutoScrollMargin = New Size(0, 50)
             Me.add("AuslegungAlternativen", userVorschlagWRAuslegungAlternative1)
+            p_frmMain.addHandlers(userVorschlagWRAuslegungAlternative1)
 
             userVerkabelung1 = New GUI.Auslegung.UserVerkabelung
             setzeStandardWerte(userVerkabelung1, "userVerkabelung1")
             Me.Controls.Add(userVerkabelung1)
             userVerkabelung1.AutoScrollMargin = New Size(0, 50)
             Me.add("userVerkabelung1", userVerkabelung1)
+            p_frmMain.addHandlers(userVerkabelung1)
 
             UserPVSpeicherFilter1 = New GUI.PVSpeicher.UserPVSpeicherFilter
             setzeStandardWerte(UserPVSpeicherFilter1, "UserPVSpeicherFilter1")
