@@ -115,4 +115,17 @@ Partial Public Class FrmAnwenderdaten
     Public Property Fusslogogroesse As String
     Public Property Dachplan1_Skalierung As String
 
+    ''' <summary>Firmenlogo, Druckposition und Länderfreigabe der Anwenderdaten gehören zur Vollversion (ohne Lizenz nicht; init).</summary>
+    Private Function isLogoFreigeschaltet() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    Private Function isDruckpositionFreigeschaltet() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    Private Function isLaenderfreigabeFreigeschaltet() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
 End Class

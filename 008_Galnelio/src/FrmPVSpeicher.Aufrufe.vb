@@ -74,4 +74,39 @@ Partial Public Class FrmPVSpeicher
     Private Sub kaTail()
     End Sub
 
+    ''' <summary>
+    ''' Verlässt (False) oder betritt (True) den Editiermodus eines mitgelieferten Speichers, in dem nur seine
+    ''' Wechselrichterliste bearbeitbar ist (buEditNichtEigenePVspeicher_Click sperrt dafür die Felder): Kopieren,
+    ''' Löschen und Bearbeiten eines eigenen Speichers verlassen ihn, die Felder sind wieder bearbeitbar.
+    ''' </summary>
+    Private Sub setzeEditiermodus(ByVal p_Editiermodus As Boolean)
+        Me.setEditModus(Not p_Editiermodus)
+    End Sub
+
+    ''' <summary>Die ID eines Speichers ist schon vergeben: ein eigener oder mitgelieferter Speicher trägt sie (Kopie, Import).</summary>
+    Private Function existiertID(ByVal p_PVSpeicher As Galnelio.Artikel.PvSpeicher) As Boolean
+        For Each liste As List(Of Galnelio.Artikel.PvSpeicher) In New List(Of Galnelio.Artikel.PvSpeicher)() {Me.m_PVSpeicherListBenutzer, Me.m_PVSpeicherListMelvaTo}
+            If liste Is Nothing Then Continue For
+            For Each vorhanden As Galnelio.Artikel.PvSpeicher In liste
+                If vorhanden IsNot p_PVSpeicher AndAlso vorhanden.ID = p_PVSpeicher.ID Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    Private Function istIdVergeben(ByVal p_PVSpeicher As Galnelio.Artikel.PvSpeicher) As Boolean
+        Return Me.existiertID(p_PVSpeicher)
+    End Function
+
+    ''' <summary>Nach dem Import zeigen die Übersicht und die Import-/Exportliste die neuen Speicher.</summary>
+    Private Sub completeDoc()
+        Me.fillListViewOverview()
+        Me.fillListViewImportExport()
+    End Sub
+
+    ''' <summary>Zeigt den Fortschritt des Dialogs (unter 100 % mit Wartecursor).</summary>
+    Private Sub setzeFortschritt(ByVal p_Prozent As Integer)
+        Me.Cursor = If(p_Prozent < 100, System.Windows.Forms.Cursors.WaitCursor, System.Windows.Forms.Cursors.Default)
+    End Sub
+
 End Class

@@ -142,6 +142,16 @@ Namespace GUI.Report
             Me.checkIxdalin()
         End Sub
 
+        ''' <summary>
+        ''' Der Export der eigenen Zeitreihen (Zeitschritte-Export mit Startjahr und Jahresanzahl): die Auswahl
+        ''' "tabEigeneZeitreihen" gibt ihn frei, die Auswahl "Akkus" sperrt ihn (comboAuswahl_SelectedTextKeyChanged).
+        ''' </summary>
+        Private Sub setEigeneZeitreihenAktiv(ByVal p_aktiv As Boolean)
+            Me.buZeitschritteExport.Enabled = p_aktiv
+            Me.comboExportErtragJahrStart.Enabled = p_aktiv
+            Me.comboExportErtragJahrAnzahl.Enabled = p_aktiv
+        End Sub
+
         ''' <summary>Das Auswahlkästchen der Wirtschaftlichkeit der Präsentation, wie die übrigen Auswahlkästchen (checkBoxen_CheckedChanged).</summary>
         Private Sub CheckBoxWirtschaftlichkeit_CheckedChanged(ByVal p_sender As Object, ByVal p_e As EventArgs)
             Me.checkBoxen_CheckedChanged(p_sender, p_e)
