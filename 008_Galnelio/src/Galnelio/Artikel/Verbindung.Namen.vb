@@ -6,6 +6,15 @@ Namespace Galnelio.Artikel
     ''' </summary>
     Partial Public Class Verbindung
 
+        ''' <summary>
+        ''' Aus dem Aufrufer (Projekt.10, calcbuchsenundSteckerBuderus) geschrieben: eine Verbindung, die nur
+        ''' unter ihrer Artikelnummer bekannt ist.
+        ''' </summary>
+        Public Sub New(ByVal p_Artikelnummer As String)
+            Me.New()
+            Me.Artikelnummer = p_Artikelnummer
+        End Sub
+
         ''' <summary>Anschlusssystem des Steckverbinders (Anschlussart).</summary>
         Public ReadOnly Property DCAnschluss As Galnelio.Typ.Anschluss
             Get

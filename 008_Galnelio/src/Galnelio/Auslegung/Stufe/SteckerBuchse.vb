@@ -26,6 +26,17 @@ Namespace Galnelio.Auslegung.Stufe
             If p_Peripherie IsNot Nothing Then PereferieID = p_Peripherie.getWert()
             Anzahl = p_Anzahl
         End Sub
+
+        ''' <summary>
+        ''' Der 4fach-Konstruktor mit der Kennung der Station als Zahl (wie Datentypen.SteckerBuchse: p_PereferieID
+        ''' ist die Fremdkennung der Peripherie), aus den Aufrufern in Projekt.10 geschrieben.
+        ''' </summary>
+        Public Sub New(ByVal p_Buchse As Galnelio.Artikel.Verbindung, ByVal p_Stecker As Galnelio.Artikel.Verbindung, ByVal p_PereferieID As Integer, ByVal p_Anzahl As Integer)
+            Buchse = p_Buchse
+            Stecker = p_Stecker
+            PereferieID = p_PereferieID
+            Anzahl = p_Anzahl
+        End Sub
     End Class
 
 End Namespace

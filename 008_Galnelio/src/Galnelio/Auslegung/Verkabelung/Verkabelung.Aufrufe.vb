@@ -58,6 +58,20 @@ Namespace Galnelio.Auslegung.Verkabelung
     Partial Public Class StreckeList
 
         ''' <summary>
+        ''' Aus dem Aufrufer (Projekt.10, calcbuchsenundSteckerAlvavel) geschrieben: der Nennquerschnitt der Kabel
+        ''' der Liste in ganzen mm² (der größte ihrer Strecken; 0 ohne Kabel).
+        ''' </summary>
+        Public ReadOnly Property Nennquerschnitt As Integer
+            Get
+                Dim querschnitt As Decimal = 0D
+                For Each strecke As Galnelio.Interface.Elektrik.IStrecke In Strecken
+                    If strecke IsNot Nothing AndAlso strecke.Kabel IsNot Nothing Then querschnitt = Math.Max(querschnitt, strecke.Kabel.Nennquerschnitt_mm2)
+                Next
+                Return CInt(querschnitt)
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Geschrieben nach den Aufrufern (GUI/Auslegung/UserVerkabelungitem.5.vb): die Strecken der
         ''' Liste, wenn sie an der Station des Namens p_Typ beginnt, sonst Nothing.
         ''' </summary>
