@@ -75,6 +75,14 @@ Partial Public Class FrmPVSpeicher
     End Sub
 
     ''' <summary>
+    ''' Verbindet einen Eintrag der Kompatibilitätsliste mit seinem Wechselrichter (lv_WRKompatiblitaet_VisibleChanged):
+    ''' das Abhaken liest ihn aus dem Tag des Eintrags (lv_WRKompatiblitaet_ItemCheckd).
+    ''' </summary>
+    Private Sub MarkierungViewItemWechselrichter(ByVal p_Item As System.Windows.Forms.ListViewItem, ByVal p_Wechselrichter As Galnelio.Artikel.Wechselrichter)
+        p_Item.Tag = p_Wechselrichter
+    End Sub
+
+    ''' <summary>
     ''' Verlässt (False) oder betritt (True) den Editiermodus eines mitgelieferten Speichers, in dem nur seine
     ''' Wechselrichterliste bearbeitbar ist (buEditNichtEigenePVspeicher_Click sperrt dafür die Felder): Kopieren,
     ''' Löschen und Bearbeiten eines eigenen Speichers verlassen ihn, die Felder sind wieder bearbeitbar.

@@ -17,7 +17,7 @@
     Friend WithEvents buDelete As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buNew As Galnelio.Controls.ButtonLanguage
     Friend WithEvents buUebernehmen As Galnelio.Controls.ButtonLanguage
-    Friend WithEvents btn_neueSuche As Galnelio.Controls.ButtonLanguage
+    Friend WithEvents btn_neueSuche As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents txtHersteller As Galnelio.Controls.TextBox
     Friend WithEvents txtTypenbezeichnung As Galnelio.Controls.TextBox
     Friend WithEvents txtModulbezeichnung As Galnelio.Controls.TextBox
@@ -165,7 +165,7 @@
         Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
         Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
         Me.buUebernehmen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmen", .Visible = False}
-        Me.btn_neueSuche = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_neueSuche", .Visible = False}
+        Me.btn_neueSuche = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "btn_neueSuche", .Visible = False, .Appearance = System.Windows.Forms.Appearance.Button}
         Me.txtHersteller = New Galnelio.Controls.TextBox() With {.Name = "txtHersteller", .Visible = False}
         Me.txtTypenbezeichnung = New Galnelio.Controls.TextBox() With {.Name = "txtTypenbezeichnung", .Visible = False}
         Me.txtModulbezeichnung = New Galnelio.Controls.TextBox() With {.Name = "txtModulbezeichnung", .Visible = False}
