@@ -178,6 +178,37 @@ Namespace GUI.Service
             Me.Refresh()
         End Sub
 
+        ' Aus den Aufrufern in UserWirtschaftlichkeitsFinanzierung.11/.14/.17 geschrieben: die Seite rechnet unter
+        ' mehreren Namen nach; alle führen auf AktualisiereWirtschaftlichkeit.
+
+        ''' <summary>Rechnet nach einer geänderten Eingabe (Umsatzsteuer, Steuersätze) nach.</summary>
+        Private Sub Neuberechnen()
+            Me.AktualisiereWirtschaftlichkeit()
+        End Sub
+
+        Private Sub Calc()
+            Me.AktualisiereWirtschaftlichkeit()
+        End Sub
+
+        Private Sub Calculate()
+            Me.AktualisiereWirtschaftlichkeit()
+        End Sub
+
+        ''' <summary>Übernimmt die Eingaben der Seite ins Projekt: Leistung und spezifischen Ertrag, die Kredite.</summary>
+        Private Sub GetInputValues()
+            Me.berechneErtrag()
+            Me.SpeichereKredite()
+        End Sub
+
+        ''' <summary>
+        ''' Die Investition aus der Auslegung neu (wie der Knopf btnInvestRefresh), dann wird nachgerechnet
+        ''' (aktualisiere_Investitionskosten_und_Kredite).
+        ''' </summary>
+        Private Shared Sub RefreshAuslegungInvestition(ByVal p_Seite As UserWirtschaftlichkeitsFinanzierung)
+            p_Seite.txtInvest.Text = CStr(p_Seite.BerechneInvestitionssumme(True, True))
+            p_Seite.AktualisiereWirtschaftlichkeit()
+        End Sub
+
     End Class
 
 End Namespace
