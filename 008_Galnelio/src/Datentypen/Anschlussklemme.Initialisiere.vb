@@ -11,6 +11,16 @@ Namespace Datentypen
             m_Mppt = 0
         End Sub
 
+        ''' <summary>
+        ''' Aus dem Aufrufer (PrintRangeDCPlan.4) geschrieben: die Module je Strang der Klemme; das Produkt mit
+        ''' AnzahlStraenge ist 0 bei einer Klemme ohne Module oder ohne Stränge.
+        ''' </summary>
+        Public ReadOnly Property Anzahl() As Integer
+            Get
+                Return m_AnzModuleProString
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -59,6 +59,13 @@ Namespace Galnelio.Artikel
 
     Partial Public Class Freischalter
 
+        ''' <summary>Aus dem Aufrufer (PrintRangeDCPlan.9) geschrieben: die Eingänge (Stränge) des Freischalters.</summary>
+        Public ReadOnly Property AnzahlEingaenge As Integer
+            Get
+                Return Me.StranganzahlMax_Eingang
+            End Get
+        End Property
+
         ''' <summary>
         ''' Aus dem Aufrufer (Kombination.3) geschrieben: der Posten, unter dem der gefundene
         ''' DC-Freischalter in die Stückliste geht, der Freischalter selbst, einmal.

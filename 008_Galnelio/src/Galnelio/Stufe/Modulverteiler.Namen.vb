@@ -5,6 +5,20 @@ Namespace Galnelio.Stufe
     ''' </summary>
     Partial Public Class Modulverteiler
 
+        ''' <summary>Aus dem Aufrufer (PrintRangeDCPlan.4) geschrieben: wie viele Modulverteiler die Stufe hat (Anzahl).</summary>
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Anzahl
+            End Get
+        End Property
+
+        ''' <summary>Aus dem Aufrufer (PrintRangeDCPlan.4) geschrieben: der Typ (Artikel) des Modulverteilers, mit seinen Eingängen.</summary>
+        Public ReadOnly Property Typ() As Artikel.Modulverteiler
+            Get
+                Return m_Modulverteiler
+            End Get
+        End Property
+
         ''' <summary>Der Modulverteiler-Artikel der Stufe (Modulverteiler).</summary>
         Public ReadOnly Property Modulverteilerartikel() As Artikel.Modulverteiler
             Get
