@@ -10,7 +10,7 @@ Partial Class UserPVSpeicherFilter
     Friend WithEvents cb_ACDC_System As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents chk_Foerderfaehig As System.Windows.Forms.CheckBox
     Friend WithEvents lbl_Foerderfaehig As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cb_Foerderfaehig As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cb_Foerderfaehig As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chk_Netzparallel As System.Windows.Forms.CheckBox
     Friend WithEvents lbl_Netzparallel As Galnelio.Controls.LabelLanguage
     Friend WithEvents cb_Netzparallel As Galnelio.Controls.ComboBoxLanguage

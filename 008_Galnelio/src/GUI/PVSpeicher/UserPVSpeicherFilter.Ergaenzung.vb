@@ -9,6 +9,36 @@ Partial Public Class UserPVSpeicherFilter
         Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, p_Objekt)
     End Sub
 
+    ' Aus den Aufrufern in UserPVSpeicherFilter.5 geschrieben (Filter anpassen und ausblenden, gespeicherte
+    ' Filter, Kontextmenü der Ergebnisliste).
+
+    ''' <summary>Sperrt (True) eine Liste der Seite, solange der Filter bearbeitet wird, oder gibt sie wieder frei.</summary>
+    Private Sub ListView_DeaktivereFilterElemente(ByVal p_Liste As System.Windows.Forms.ListView, ByVal p_Deaktivieren As Boolean)
+        p_Liste.Enabled = Not p_Deaktivieren
+    End Sub
+
+    ''' <summary>Der Stand des Filters, den die Statuszeile zeigt: die Anzahl der Speicher, die er ergibt.</summary>
+    Private ReadOnly Property MeinStatus As String
+        Get
+            Return Me.labAnzahlPVSpeicher.Text
+        End Get
+    End Property
+
+    ''' <summary>Schreibt den Stand des Filters in die Statuszeile.</summary>
+    Private Sub SetFilterStat(ByVal p_Statuszeile As System.Windows.Forms.Control, ByVal p_Status As String)
+        p_Statuszeile.Text = p_Status
+    End Sub
+
+    ''' <summary>Wählt den gespeicherten Filter des Namens in der Filterauswahl (wie initComboBoxPVSpeicherFilter).</summary>
+    Private Sub SetFilterName(ByVal p_FilterName As String, ByVal p_VorhandeneFilterAuswaehlen As Boolean)
+        Me.initComboBoxPVSpeicherFilter(p_FilterName, p_VorhandeneFilterAuswaehlen)
+    End Sub
+
+    ''' <summary>Hakt einen Eintrag der Ergebnisliste an oder ab (Alle, Keinen, Auswahl umkehren).</summary>
+    Private Sub AktualisiereDataGridItem(ByVal p_Eintrag As System.Windows.Forms.ListViewItem, ByVal p_Ausgewaehlt As Boolean)
+        p_Eintrag.Checked = p_Ausgewaehlt
+    End Sub
+
     ''' <summary>
     ''' Die Spalten der Herstellerliste: jeder Name ist der Text seines Spaltenkopfes und der
     ''' Schlüssel, unter dem die Liste die eingebetteten Steuerelemente der Spalte führt

@@ -97,7 +97,7 @@ Partial Public Class UserPVSpeicherFilter
         Me.CheckBox1 = New System.Windows.Forms.CheckBox() With {.Name = "CheckBox1", .Location = New System.Drawing.Point(8, 652)}
         Me.CheckBox3 = New System.Windows.Forms.CheckBox() With {.Name = "CheckBox3", .Location = New System.Drawing.Point(8, 680)}
         Me.cb_ACDC_System = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_ACDC_System", .Location = New System.Drawing.Point(8, 708)}
-        Me.cb_Foerderfaehig = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Foerderfaehig", .Location = New System.Drawing.Point(8, 736)}
+        Me.cb_Foerderfaehig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cb_Foerderfaehig", .Location = New System.Drawing.Point(8, 736)}
         Me.cb_Netzparallel = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Netzparallel", .Location = New System.Drawing.Point(8, 764)}
         Me.cb_FilterWaehlen = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_FilterWaehlen", .Location = New System.Drawing.Point(8, 792)}
         Me.comboDatenbank = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboDatenbank", .Location = New System.Drawing.Point(8, 820)}
