@@ -176,6 +176,17 @@ Partial Public Class FrmPVModule
         Next
     End Sub
 
+    ''' <summary>Die ID des Moduls ist schon vergeben: ein anderes eigenes oder mitgeliefertes Modul trägt sie (buCopy_Click: die Kopie bekommt dann eine neue).</summary>
+    Private Function existiertPVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean
+        For Each liste As List(Of Galnelio.Artikel.PVModul) In New List(Of Galnelio.Artikel.PVModul)() {Me.m_PVModuleListBenutzer, Me.m_PVModuleListMelvaTo}
+            If liste Is Nothing Then Continue For
+            For Each vorhanden As Galnelio.Artikel.PVModul In liste
+                If vorhanden IsNot p_PVModul AndAlso vorhanden.ID = p_PVModul.ID Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
 End Class
 
 
