@@ -206,9 +206,13 @@ Public Class DaecherListe
         Return p_Dach IsNot Nothing AndAlso Contains(p_Dach)
     End Function
 
-    ''' <summary>Übernimmt das Dach ins Projekt, wie aktualisiereDach.</summary>
+    ''' <summary>
+    ''' Übernimmt das Dach ins Projekt, wie aktualisiereDach, als das gewählte Dach: die neue Dachzeichnung der
+    ''' Generatordaten ersetzt die aktuelle (ModPVscout.2), auch wenn diese noch keines der Dächer der Liste war.
+    ''' </summary>
     Public Sub Uebernehmen(ByVal p_Dach As Dachzeichnung.Data.Dachzeichnung)
         aktualisiereDach(p_Dach)
+        If p_Dach IsNot Nothing Then ModPVscout.setzeSelektiertesDachID(p_Dach.ID)
     End Sub
 
     ''' <summary>Speichert die Daten eines Dachs in der Liste, wie aktualisiereDach.</summary>

@@ -614,6 +614,7 @@ Module ModPVscout
         Add_eventStarteAngebotstext(p_frmMain, New FrmMain.eventStarteAngebotstextEventHandler(AddressOf g_dlgMain_eventStarteAngebotstext))
         Add_RoofSelectedChanged(p_frmMain, New FrmMain.RoofSelectedChangedEventHandler(AddressOf g_dlgMain_RoofSelectedChanged))
         Add_SchreibeGeneratorDatenAufGeneratorDatenGui(p_frmMain, New FrmMain.SchreibeGeneratorDatenAufGeneratorDatenGuiEventHandler(AddressOf g_dlgMain_SchreibeGeneratorDatenAufGeneratorDatenGui))
+        Add_LeseGeneratorDatenVonGeneratorDatenGui(p_frmMain, New FrmMain.LeseGeneratorDatenVonGeneratorDatenGuiEventHandler(AddressOf g_dlgMain_LeseGeneratorDatenVonGeneratorDatenGui))
         Add_eventSchreibeWerteVonPraesentationAufGui(p_frmMain, New FrmMain.eventSchreibeWerteVonPraesentationAufGuiEventHandler(AddressOf g_dlgMain_eventSchreibeWerteVonPraesentationAufGui))
         Add_WirtschaftlichkeitsDatenHolenFuerKreditkonditionen(p_frmMain, New FrmMain.WirtschaftlichkeitsDatenHolenFuerKreditkonditionenEventHandler(AddressOf g_dlgMain_WirtschaftlichkeitsDatenHolenFuerKreditkonditionen))
         Add_WirtschaftlichkeitPVProfitProjektHolen(p_frmMain, New FrmMain.WirtschaftlichkeitPVProfitProjektHolenEventHandler(AddressOf g_dlgMain_WirtschaftlichkeitPVProfitProjektHolen))

@@ -191,6 +191,31 @@ Partial Public Module ModPVscout
     End Function
 
     ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>
+    ''' <summary>Die Freifläche (und die Dachfläche auf einem Dach) gehört zur Vollversion, wie die Verschattung (ModPVscout.58).</summary>
+    Friend Function IstFreiflaecheLizenziert() As Boolean
+        Return Galnelio.Lizenz.LizenzInfo.istVollversion()
+    End Function
+
+    ''' <summary>Die Zeichenfläche der Seite Dachmaße (der Dachzeichnung im Hauptfenster); ohne Hauptfenster Nothing.</summary>
+    Private Function ZeichenflaecheDerDachzeichnung() As Galnelio.Dachzeichnung.RoofElemente
+        If g_dlgMain Is Nothing OrElse g_dlgMain.navUserMainFrameUserContainer Is Nothing Then Return Nothing
+        Return GetZeichenflaeche(GetZeichnung(g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1))
+    End Function
+
+    ''' <summary>
+    ''' Setzt die Modulbelegung der Dachzeichnung zurück (ModPVscout.2, wenn sich Aufständerungs- oder
+    ''' Modulausrichtungswinkel ändern): ihre Modulfelder und Module fallen weg, wie beim Wechsel des Gestellsystems.
+    ''' </summary>
+    Private Sub ZuruecksetzenModulbelegung()
+        LoescheModulfelder(ZeichenflaecheDerDachzeichnung())
+        LoescheBelegung(ZeichenflaecheDerDachzeichnung())
+    End Sub
+
+    ''' <summary>Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen).</summary>
+    Private Sub AktualisiereAnsicht()
+        AktualisiereAnsicht(ZeichenflaecheDerDachzeichnung())
+    End Sub
+
     Friend Function freischalterExist(ByVal p_Stufe As Galnelio.Auslegung.Stufe.Freischalter) As Boolean
         Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
     End Function

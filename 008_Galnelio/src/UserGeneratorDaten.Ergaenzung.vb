@@ -13,6 +13,7 @@ Partial Public Class UserGeneratorDaten
     ''' sie aufruft: p_doAction False setzt nur die Eingaben der Dachart.
     ''' </summary>
     Private Sub waehleDachart(ByVal sender As Galnelio.Controls.RadioButton.RadioButtonPicture, ByVal p_doAction As Boolean)
+        waehleDachartknopf(sender)
         RadioButtonDachartChanged(sender, p_doAction)
     End Sub
 
@@ -21,7 +22,22 @@ Partial Public Class UserGeneratorDaten
     ''' CheckedChanged-Handler der Dachformen sie aufrufen.
     ''' </summary>
     Private Sub rbcRadioButton_CheckedChanged(ByVal sender As Galnelio.Controls.RadioButton.RadioButtonPicture, ByVal p_doAction As Boolean)
+        waehleDachartknopf(sender)
         RadioButtonDachartChanged(sender, p_doAction)
+    End Sub
+
+    ''' <summary>
+    ''' RadioButtonDachartChanged liest die Dachart aus den Knöpfen rbnDachArt*, die Seite zeigt die Bildknöpfe rbp*: der
+    ''' zur gewählten Dachart passende rbnDachArt*-Knopf wird mitgewählt (Schlepp- und Dreieckdach haben keinen; ohne
+    ''' Bildknopf wird keiner gewählt).
+    ''' </summary>
+    Private Sub waehleDachartknopf(ByVal p_Bildknopf As Galnelio.Controls.RadioButton.RadioButtonPicture)
+        Dim knoepfe As New Dictionary(Of Galnelio.Controls.RadioButton.RadioButtonPicture, Galnelio.Controls.RadioButton.RadioButtonLanguage) From {
+            {rbpSatteldach, rbnDachArtSattel}, {rbpPultdach, rbnDachArtPult}, {rbpWalmdach, rbnDachArtWalm},
+            {rbpKrueppelwalmdach, rbnDachArtKrueppelwalm}, {rbpFlachdach, rbnDachartFlach}}
+        For Each knopf As Galnelio.Controls.RadioButton.RadioButtonLanguage In knoepfe.Values
+            knopf.Checked = p_Bildknopf IsNot Nothing AndAlso knoepfe.ContainsKey(p_Bildknopf) AndAlso knoepfe(p_Bildknopf) Is knopf
+        Next
     End Sub
 
     ''' <summary>
@@ -233,6 +249,63 @@ Partial Public Class UserGeneratorDaten
         End Using
         Return bild
     End Function
+
+    ' ---- Die Eingaben unter den Namen, unter denen der Leser der Seite (ModPVscout.2) sie liest ----
+
+    ''' <summary>
+    ''' Die Maße a bis e des Dachs in Metern (erzeugeDachEckpunkte): Dachlänge und -breite und die drei Zusatzmaße, wie
+    ''' die Vorgaben der Dacharten (setDefault...) sie setzen (Walmdach: c die Zusatzlänge; Schleppdach: c bis e).
+    ''' </summary>
+    Public ReadOnly Property Abmessung1 As Decimal
+        Get
+            Return NumericUpDownDachlaenge.Value
+        End Get
+    End Property
+
+    Public ReadOnly Property Abmessung2 As Decimal
+        Get
+            Return NumericUpDownDachbreite.Value
+        End Get
+    End Property
+
+    Public ReadOnly Property Abmessung3 As Decimal
+        Get
+            Return NumericUpDownZusatzlaenge.Value
+        End Get
+    End Property
+
+    Public ReadOnly Property Abmessung4 As Decimal
+        Get
+            Return NumericUpDownZusatzhoehe.Value
+        End Get
+    End Property
+
+    Public ReadOnly Property Abmessung5 As Decimal
+        Get
+            Return NumericUpDownZusatzbreite.Value
+        End Get
+    End Property
+
+    ''' <summary>Die Gebäudehöhe in Metern.</summary>
+    Public ReadOnly Property Gebaeudehoehe As Decimal
+        Get
+            Return NumericUpDownGebaeudehoehe.Value
+        End Get
+    End Property
+
+    ''' <summary>Der Winkel der Modulausrichtung (Flachdach, nicht dachkantenparallel) in Grad.</summary>
+    Public ReadOnly Property Modulausrichtungswinkel As Decimal
+        Get
+            Return numModulausrichtung.Value
+        End Get
+    End Property
+
+    ''' <summary>Der Aufständerungswinkel der Module (Flachdach) in Grad.</summary>
+    Public ReadOnly Property Aufstaenderungswinkel As Decimal
+        Get
+            Return numAufstaenderwinkel.Value
+        End Get
+    End Property
 
     Private Sub fuelleMaxModulreihenzahl()
         cmbMaxModulreihenzahl.Items.Clear()

@@ -153,12 +153,25 @@
     ''' </summary>
     Public Property SideHeaderTextKey As String
 
+    ' Inputs the reader of the page (ModPVscout.2, LeseGeneratorDatenVonGeneratorDatenGui) reads and no part creates.
+    Friend WithEvents rbFreieForm As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents rbSonderform As Galnelio.Controls.RadioButton.RadioButtonPicture
+    Friend WithEvents nudPfettenbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents nudSparrenbreite As Galnelio.Controls.NumericUpDown
+    Friend WithEvents txtModulzwischenraum As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtWindgeschwindigkeit As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents cboLastzone As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cboModultyp As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents chkDachdachflaeche As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents chkDachdachflaecheFreiflaeche As Galnelio.Controls.CheckBoxLanguage
+
     Friend pnlDacharten As System.Windows.Forms.FlowLayoutPanel
 
     Public Sub New()
         InitializeComponent()
         InitializeSteuerelemente()
         InitComboDachkonstruktionen()
+        initStartPosZiegelraster()
         fuelleMaxModulreihenzahl()
     End Sub
 
@@ -206,7 +219,7 @@
         Me.kantenDropdownGiebelActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownGiebelActive", .Visible = False}
         Me.kantenDropdownTraufeActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownTraufeActive", .Visible = False}
         Me.NumericUpDownAbstandPfetten = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAbstandPfetten", .Visible = False}
-        Me.NumericUpDownAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAzimut", .Visible = False}
+        Me.NumericUpDownAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAzimut", .Visible = False, .Maximum = 360D}
         Me.NumericUpDownDachbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachbreite", .Visible = False}
         Me.NumericUpDownDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachlaenge", .Visible = False}
         Me.NumericUpDownDachneigung = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachneigung", .Visible = False}
@@ -225,15 +238,17 @@
         Me.numAnzahlModulreihen = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnzahlModulreihen", .Visible = False}
         Me.numAnzahlReihen = New Galnelio.Controls.NumericUpDown() With {.Name = "numAnzahlReihen", .Visible = False}
         Me.numAufstaenderwinkel = New Galnelio.Controls.NumericUpDown() With {.Name = "numAufstaenderwinkel", .Visible = False}
-        Me.numAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "numAzimut", .Visible = False}
-        Me.numDachbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachbreite", .Visible = False}
-        Me.numDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachlaenge", .Visible = False}
-        Me.numDachneigung = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachneigung", .Visible = False}
+        ' The roof-type defaults of Krüppelwalm, Dreieck and Flachdach (setDefault*, UserGeneratorDaten.9) write the same
+        ' inputs under their other names (the same defaults 15/5/20/4 as Walmdach's): one input, two names.
+        Me.numAzimut = Me.NumericUpDownAzimut
+        Me.numDachbreite = Me.NumericUpDownDachlaenge
+        Me.numDachlaenge = Me.NumericUpDownDachbreite
+        Me.numDachneigung = Me.NumericUpDownDachneigung
         Me.numDachueberstand = New Galnelio.Controls.NumericUpDown() With {.Name = "numDachueberstand", .Visible = False}
         Me.numFirsthoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numFirsthoehe", .Visible = False}
-        Me.numFirstlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "numFirstlaenge", .Visible = False}
-        Me.numGebaeudehoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numGebaeudehoehe", .Visible = False}
-        Me.numKrueppelwalmhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numKrueppelwalmhoehe", .Visible = False}
+        Me.numFirstlaenge = Me.NumericUpDownZusatzlaenge
+        Me.numGebaeudehoehe = Me.NumericUpDownGebaeudehoehe
+        Me.numKrueppelwalmhoehe = Me.NumericUpDownZusatzhoehe
         Me.numLeistungGesamt = New Galnelio.Controls.NumericUpDown() With {.Name = "numLeistungGesamt", .Visible = False}
         Me.numModulausrichtung = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulausrichtung", .Visible = False}
         Me.numModulbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulbreite", .Visible = False}
@@ -314,9 +329,19 @@
         Me.txtVerlustVerschmutzung = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustVerschmutzung", .Visible = False}
         Me.txtVerlustWechselrichter = New Galnelio.Controls.TextBox() With {.Name = "txtVerlustWechselrichter", .Visible = False}
         Me.txtWindlast = New Galnelio.Controls.TextBox() With {.Name = "txtWindlast", .Visible = False}
+        Me.rbFreieForm = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbFreieForm", .Visible = False}
+        Me.rbSonderform = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbSonderform", .Visible = False}
+        Me.nudPfettenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudPfettenbreite", .Visible = False}
+        Me.nudSparrenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudSparrenbreite", .Visible = False}
+        Me.txtModulzwischenraum = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtModulzwischenraum", .Visible = False}
+        Me.txtWindgeschwindigkeit = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtWindgeschwindigkeit", .Visible = False}
+        Me.cboLastzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboLastzone", .Visible = False}
+        Me.cboModultyp = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboModultyp", .Visible = False}
+        Me.chkDachdachflaeche = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDachdachflaeche", .Visible = False}
+        Me.chkDachdachflaecheFreiflaeche = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDachdachflaecheFreiflaeche", .Visible = False}
         Me.upBlitzschutz = New Galnelio.UserpartBlitzschutz() With {.Name = "upBlitzschutz", .Visible = False}
         Me.ucAktionsleiste = New UserAktionsleiste() With {.Name = "ucAktionsleiste", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.CheckBoxAufgestaendert, Me.CheckBoxModulausrichtungSueden, Me.CheckBoxTrapezblech, Me.CheckBoxTrapezblechZweispaltig, Me.chkAutoMontageebene, Me.chkDddachFreistellVordergrund, Me.chkbx_Cust_konterlattung, Me.ComboDachdeckung, Me.ComboMaterial, Me.cbModulausrichtung, Me.cbSchneelastzone, Me.cbWindzone, Me.cb_DachausrichtungKleinMP1, Me.cb_Dacheindeckung, Me.cb_auswahl_Blech, Me.cb_auswahl_Stahl, Me.cbo_startposziegelraster, Me.cmbDachkonstruktion, Me.cmbMaxModulreihenzahl, Me.Label28, Me.LabelAbstandPfetten, Me.label_lbl_cust_EckTrapezFarbe, Me.label_staehleblech, Me.lbModulAusrichtung, Me.lblAnzahlModule, Me.lblDachueberstand, Me.lblEingabe1, Me.lblEingabe2, Me.lblEingabe3, Me.lblEingabe4, Me.lblFirsthoehe, Me.lblTraufhoehe, Me.lbl_Cust_TrapeztafelFarbe_Gruppieren, Me.lbl_cust_EckTrapezFarbe, Me.KantenDDW_Blechdicke_Rinne1000, Me.KantenDDW_Blechdicke_Stirn1000, Me.blechDropdown, Me.kantenDropdownGiebelActive, Me.kantenDropdownTraufeActive, Me.NumericUpDownAbstandPfetten, Me.NumericUpDownAzimut, Me.NumericUpDownDachbreite, Me.NumericUpDownDachlaenge, Me.NumericUpDownDachneigung, Me.NumericUpDownGebaeudehoehe, Me.NumericUpDownSparrenabstand, Me.NumericUpDownVorgabe, Me.NumericUpDownZusatzbreite, Me.NumericUpDownZusatzhoehe, Me.NumericUpDownZusatzlaenge, Me.ModulBreiteSpinner, Me.numAbstandModuleHorizontal, Me.numAbstandModuleVertikal, Me.numAbstandModulreihen, Me.numAnstellwinkel, Me.numAnzahlFelder, Me.numAnzahlModulreihen, Me.numAnzahlReihen, Me.numAufstaenderwinkel, Me.numAzimut, Me.numDachbreite, Me.numDachlaenge, Me.numDachneigung, Me.numDachueberstand, Me.numFirsthoehe, Me.numFirstlaenge, Me.numGebaeudehoehe, Me.numKrueppelwalmhoehe, Me.numLeistungGesamt, Me.numModulausrichtung, Me.numModulbreite, Me.numModulhoehe, Me.numNeigung, Me.numTraufhoehe, Me.zbRandabstandLinks, Me.zbRandabstandOben, Me.zbRandabstandRechts, Me.zbRandabstandUnten, Me.TextGebaeudeHoehe, Me.panModulausrichtung, Me.panSpaltenbreite, Me.panel_Cust_ziegelsysteme, Me.pnlDachOptionen, Me.pnlErgebnis, Me.pnlGenerator2Layout, Me.pnlOptionGeneric1Layout, Me.pnlOptionSchraeg1, Me.pnlOptionSchraeg2, Me.pnlWirtschaftlichkeitsdaten, Me.scrMainframeAnteil, Me.tlpOptionOrientierung, Me.picDachform, Me.picKreisbogen, Me.rb_cust_Blechtafeln, Me.rb_cust_Staehle, Me.rb_cust_TrapeztafelFarbe_Gruppieren, Me.rbnDachArtKeil, Me.rbnDachArtKrueppelwalm, Me.rbnDachArtMansard, Me.rbnDachArtPult, Me.rbnDachArtSattel, Me.rbnDachArtVordach, Me.rbnDachArtWalm, Me.rbnDachArtZelt, Me.rbnDachartFlach, Me.rbpAufstaendert, Me.rbpFassade, Me.rbpFreiflaeche, Me.rbpMontageAufdach, Me.rbpMontageFlachdach, Me.rbpMontageIndach, Me.rbpMontageSchraegdach, Me.rbpPVAbgehaengt, Me.rbpPVAufgestaendert, Me.rbpPVFlachdach, Me.rbpPVMast, Me.rbpSchraegdach, Me.buAuslegungStarten, Me.buBerechnungStarten, Me.buModuleBelegen, Me.buVerschattung, Me.txtAnstellwinkel, Me.txtDachbreite, Me.txtDachlaenge, Me.txtDachneigung, Me.txtFirstkanteHöhe2, Me.txtFirstkappenhöhe, Me.txtGebaeudehoehe, Me.txtHoeheUeberNN, Me.txtNeigung, Me.txtNeigungswinkel, Me.txtRaumausrichtung, Me.txtSchneelast, Me.txtSparrenabstand, Me.txtStreckeFirstKappen, Me.txtVerlustKabel, Me.txtVerlustMismatch, Me.txtVerlustVerschmutzung, Me.txtVerlustWechselrichter, Me.txtWindlast, Me.upBlitzschutz, Me.ucAktionsleiste, Me.navigationsLeiste, Me.generatorVorschau, Me.statusMonitorDach}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.CheckBoxAufgestaendert, Me.CheckBoxModulausrichtungSueden, Me.CheckBoxTrapezblech, Me.CheckBoxTrapezblechZweispaltig, Me.chkAutoMontageebene, Me.chkDddachFreistellVordergrund, Me.chkbx_Cust_konterlattung, Me.ComboDachdeckung, Me.ComboMaterial, Me.cbModulausrichtung, Me.cbSchneelastzone, Me.cbWindzone, Me.cb_DachausrichtungKleinMP1, Me.cb_Dacheindeckung, Me.cb_auswahl_Blech, Me.cb_auswahl_Stahl, Me.cbo_startposziegelraster, Me.cmbDachkonstruktion, Me.cmbMaxModulreihenzahl, Me.Label28, Me.LabelAbstandPfetten, Me.label_lbl_cust_EckTrapezFarbe, Me.label_staehleblech, Me.lbModulAusrichtung, Me.lblAnzahlModule, Me.lblDachueberstand, Me.lblEingabe1, Me.lblEingabe2, Me.lblEingabe3, Me.lblEingabe4, Me.lblFirsthoehe, Me.lblTraufhoehe, Me.lbl_Cust_TrapeztafelFarbe_Gruppieren, Me.lbl_cust_EckTrapezFarbe, Me.KantenDDW_Blechdicke_Rinne1000, Me.KantenDDW_Blechdicke_Stirn1000, Me.blechDropdown, Me.kantenDropdownGiebelActive, Me.kantenDropdownTraufeActive, Me.NumericUpDownAbstandPfetten, Me.NumericUpDownAzimut, Me.NumericUpDownDachbreite, Me.NumericUpDownDachlaenge, Me.NumericUpDownDachneigung, Me.NumericUpDownGebaeudehoehe, Me.NumericUpDownSparrenabstand, Me.NumericUpDownVorgabe, Me.NumericUpDownZusatzbreite, Me.NumericUpDownZusatzhoehe, Me.NumericUpDownZusatzlaenge, Me.ModulBreiteSpinner, Me.numAbstandModuleHorizontal, Me.numAbstandModuleVertikal, Me.numAbstandModulreihen, Me.numAnstellwinkel, Me.numAnzahlFelder, Me.numAnzahlModulreihen, Me.numAnzahlReihen, Me.numAufstaenderwinkel, Me.numAzimut, Me.numDachbreite, Me.numDachlaenge, Me.numDachneigung, Me.numDachueberstand, Me.numFirsthoehe, Me.numFirstlaenge, Me.numGebaeudehoehe, Me.numKrueppelwalmhoehe, Me.numLeistungGesamt, Me.numModulausrichtung, Me.numModulbreite, Me.numModulhoehe, Me.numNeigung, Me.numTraufhoehe, Me.zbRandabstandLinks, Me.zbRandabstandOben, Me.zbRandabstandRechts, Me.zbRandabstandUnten, Me.TextGebaeudeHoehe, Me.panModulausrichtung, Me.panSpaltenbreite, Me.panel_Cust_ziegelsysteme, Me.pnlDachOptionen, Me.pnlErgebnis, Me.pnlGenerator2Layout, Me.pnlOptionGeneric1Layout, Me.pnlOptionSchraeg1, Me.pnlOptionSchraeg2, Me.pnlWirtschaftlichkeitsdaten, Me.scrMainframeAnteil, Me.tlpOptionOrientierung, Me.picDachform, Me.picKreisbogen, Me.rb_cust_Blechtafeln, Me.rb_cust_Staehle, Me.rb_cust_TrapeztafelFarbe_Gruppieren, Me.rbnDachArtKeil, Me.rbnDachArtKrueppelwalm, Me.rbnDachArtMansard, Me.rbnDachArtPult, Me.rbnDachArtSattel, Me.rbnDachArtVordach, Me.rbnDachArtWalm, Me.rbnDachArtZelt, Me.rbnDachartFlach, Me.rbpAufstaendert, Me.rbpFassade, Me.rbpFreiflaeche, Me.rbpMontageAufdach, Me.rbpMontageFlachdach, Me.rbpMontageIndach, Me.rbpMontageSchraegdach, Me.rbpPVAbgehaengt, Me.rbpPVAufgestaendert, Me.rbpPVFlachdach, Me.rbpPVMast, Me.rbpSchraegdach, Me.buAuslegungStarten, Me.buBerechnungStarten, Me.buModuleBelegen, Me.buVerschattung, Me.txtAnstellwinkel, Me.txtDachbreite, Me.txtDachlaenge, Me.txtDachneigung, Me.txtFirstkanteHöhe2, Me.txtFirstkappenhöhe, Me.txtGebaeudehoehe, Me.txtHoeheUeberNN, Me.txtNeigung, Me.txtNeigungswinkel, Me.txtRaumausrichtung, Me.txtSchneelast, Me.txtSparrenabstand, Me.txtStreckeFirstKappen, Me.txtVerlustKabel, Me.txtVerlustMismatch, Me.txtVerlustVerschmutzung, Me.txtVerlustWechselrichter, Me.txtWindlast, Me.upBlitzschutz, Me.ucAktionsleiste, Me.rbFreieForm, Me.rbSonderform, Me.nudPfettenbreite, Me.nudSparrenbreite, Me.txtModulzwischenraum, Me.txtWindgeschwindigkeit, Me.cboLastzone, Me.cboModultyp, Me.chkDachdachflaeche, Me.chkDachdachflaecheFreiflaeche, Me.navigationsLeiste, Me.generatorVorschau, Me.statusMonitorDach}
             Me.Controls.Add(ctrl)
         Next
         ' The roof types are one group of their own (a picture button unchecks the others of its container: in the

@@ -46,7 +46,7 @@ Partial Public Module ModPVscout
         neueDachzeichnung = New DatenDachzeichnung()
 
         'KONSTRUKTION
-        neueDachzeichnung.Dachkonstruktion = DirectCast(generatordaten.cboDachkonstruktion.SelectedValue, Galnelio.Typ.Dachkonstruktion)
+        neueDachzeichnung.Dachkonstruktion = DirectCast(generatordaten.ComboDachkonstruktion.SelectedItem, Galnelio.Typ.Dachkonstruktion)
 
         'GEBÄUDEABMESSUNG
         Try
@@ -106,12 +106,12 @@ Partial Public Module ModPVscout
         End If
 
         'PV MODULAUSRICHTUNG
-        If generatordaten.rbFlachdach.Checked Then
+        If generatordaten.rbpFlachdach.Checked Then
             ' Only flat roofs can have modules that are not parallel to the roof edges. Every
             ' other roof type is forced to parallel below.
-            If generatordaten.cboModulausrichtung.SelectedValue Is Nothing Then
+            If generatordaten.cbModulausrichtung.SelectedItem Is Nothing Then
                 neueDachzeichnung.ModuleDachkantenparallel = False
-            ElseIf generatordaten.cboModulausrichtung.SelectedValue.ToString() = UserGeneratorDaten.MODULAUSRICHTUNG_DACHKANTENPARALLEL.ToString() Then
+            ElseIf generatordaten.cbModulausrichtung.SelectedItem.ToString() = UserGeneratorDaten.MODULAUSRICHTUNG_DACHKANTENPARALLEL.ToString() Then
                 neueDachzeichnung.ModuleDachkantenparallel = True
             Else
                 neueDachzeichnung.ModuleDachkantenparallel = False
@@ -121,22 +121,22 @@ Partial Public Module ModPVscout
         End If
 
         'DACHART
-        If generatordaten.rbFlachdach.Checked Then
+        If generatordaten.rbpFlachdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.FLACHDACH
-        ElseIf generatordaten.rbPultdach.Checked Then
+        ElseIf generatordaten.rbpPultdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.PULTDACH
-        ElseIf generatordaten.rbSatteldach.Checked Then
+        ElseIf generatordaten.rbpSatteldach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.SATTELDACH
-        ElseIf generatordaten.rbWalmdach.Checked Then
+        ElseIf generatordaten.rbpWalmdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.WALMDACH
-        ElseIf generatordaten.rbSchleppdach.Checked Then
+        ElseIf generatordaten.rbpSchleppdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.SCHLEPPDACH
-        ElseIf generatordaten.rbKrueppelwalmdach.Checked Then
+        ElseIf generatordaten.rbpKrueppelwalmdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.KRUEPPELWALMDACH
-        ElseIf generatordaten.rbDreieckdach.Checked Then
+        ElseIf generatordaten.rbpDreieckdach.Checked Then
             neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.DREIECKDACH
         ElseIf Not generatordaten.rbFreieForm.Checked Then
-            If Not (generatordaten.rbDreieckdach.Checked OrElse generatordaten.rbFlachdach.Checked OrElse generatordaten.rbSonderform.Checked OrElse generatordaten.rbKrueppelwalmdach.Checked OrElse generatordaten.rbPultdach.Checked OrElse generatordaten.rbSatteldach.Checked OrElse generatordaten.rbSchleppdach.Checked OrElse generatordaten.rbWalmdach.Checked) Then
+            If Not (generatordaten.rbpDreieckdach.Checked OrElse generatordaten.rbpFlachdach.Checked OrElse generatordaten.rbSonderform.Checked OrElse generatordaten.rbpKrueppelwalmdach.Checked OrElse generatordaten.rbpPultdach.Checked OrElse generatordaten.rbpSatteldach.Checked OrElse generatordaten.rbpSchleppdach.Checked OrElse generatordaten.rbpWalmdach.Checked) Then
                 neueDachzeichnung.Dachart = Galnelio.Typ.Dachart.FASSADE
                 ' A facade has no roof construction, so the construction type chosen in the combo
                 ' box is overridden.
@@ -149,8 +149,8 @@ Partial Public Module ModPVscout
 
         'AZIMUT
         Try
-            If generatordaten.nudAzimut.Enabled Then
-                neueDachzeichnung.Azimut = CInt(generatordaten.nudAzimut.Value)
+            If generatordaten.NumericUpDownAzimut.Enabled Then
+                neueDachzeichnung.Azimut = CInt(generatordaten.NumericUpDownAzimut.Value)
             Else
                 ' Integer.MinValue marks the azimuth as not set while the control is disabled.
                 neueDachzeichnung.Azimut = Integer.MinValue
@@ -166,7 +166,7 @@ Partial Public Module ModPVscout
         If neueDachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
             Try
                 ' Scaled by 100, so 0.8 becomes 80.
-                abstand = CInt(generatordaten.nudPfettenabstand.Value * 100)
+                abstand = CInt(generatordaten.NumericUpDownAbstandPfetten.Value * 100)
             Catch ex As Exception
             End Try
             Try
@@ -175,7 +175,7 @@ Partial Public Module ModPVscout
             End Try
         Else
             Try
-                abstand = CInt(generatordaten.nudSparrenabstand.Value * 100)
+                abstand = CInt(generatordaten.NumericUpDownSparrenabstand.Value * 100)
             Catch ex As Exception
             End Try
             Try
@@ -194,8 +194,8 @@ Partial Public Module ModPVscout
         End If
 
         'EINDECKUNG
-        neueDachzeichnung.Dacheindeckung = DirectCast(generatordaten.cboDacheindeckung.SelectedValue, Galnelio.Typ.Dacheindeckung)
-        If generatordaten.IstMetalldach Then
+        neueDachzeichnung.Dacheindeckung = DirectCast(generatordaten.cb_Dacheindeckung.SelectedItem, Galnelio.Typ.Dacheindeckung)
+        If generatordaten.istTrapez Then
             neueDachzeichnung.IstMetalldach = True
         Else
             neueDachzeichnung.IstMetalldach = False
@@ -209,22 +209,22 @@ Partial Public Module ModPVscout
         End Try
         neueDachzeichnung.Neigung = neigung
 
-        neueDachzeichnung.Materialart = DirectCast(generatordaten.cboMaterialart.SelectedValue, Galnelio.Typ.Materialart)
-        neueDachzeichnung.Lastzone = CDec(generatordaten.cboLastzone.SelectedValue)
-        neueDachzeichnung.Modultyp = generatordaten.cboModultyp.SelectedValue.ToString()
+        neueDachzeichnung.Materialart = DirectCast(generatordaten.comboMaterialart.SelectedItem, Galnelio.Typ.Materialart)
+        neueDachzeichnung.Lastzone = CDec(generatordaten.cboLastzone.SelectedItem)
+        neueDachzeichnung.Modultyp = generatordaten.cboModultyp.Text
 
         'RANDABSTÄNDE
-        neueDachzeichnung.RandabstandFirst = generatordaten.txtRandabstandFirst.getValueAsDecimal(0D)
-        neueDachzeichnung.RandabstandTraufe = generatordaten.txtRandabstandTraufe.getValueAsDecimal(0D)
+        neueDachzeichnung.RandabstandFirst = generatordaten.zbRandabstandOben.Value
+        neueDachzeichnung.RandabstandTraufe = generatordaten.zbRandabstandUnten.Value
         ' The gap entry is divided by 10, so 20 becomes 2.
         neueDachzeichnung.Modulzwischenraum = generatordaten.txtModulzwischenraum.getValueAsDecimal(0D) / 10
-        neueDachzeichnung.RandabstandOrtgangLinks = generatordaten.txtRandabstandOrtgangLinks.getValueAsDouble(0)
-        neueDachzeichnung.RandabstandOrtgangRechts = generatordaten.txtRandabstandOrtgangRechts.getValueAsDouble(0)
+        neueDachzeichnung.RandabstandOrtgangLinks = generatordaten.zbRandabstandLinks.Value
+        neueDachzeichnung.RandabstandOrtgangRechts = generatordaten.zbRandabstandRechts.Value
         neueDachzeichnung.Schneelast = generatordaten.txtSchneelast.getValueAsDouble(0)
         neueDachzeichnung.Windgeschwindigkeit = generatordaten.txtWindgeschwindigkeit.getValueAsDouble(0)
 
         'STARTECKE
-        neueDachzeichnung.StartPosition = DirectCast(generatordaten.cboStartPosition.SelectedValue, Galnelio.Dachzeichnung.Typ.StartPosition)
+        neueDachzeichnung.StartPosition = DirectCast(generatordaten.cbo_startposziegelraster.SelectedItem, Galnelio.Dachzeichnung.Typ.StartPosition)
 
         neueDachzeichnung.Bezeichnung = AktuelleDachzeichnung.Bezeichnung
         ' This changes the current drawing before the Equals comparison, whichever branch
@@ -232,11 +232,11 @@ Partial Public Module ModPVscout
         AktuelleDachzeichnung.Dacheindeckung = neueDachzeichnung.Dacheindeckung
         ' The default mounting system depends on the new drawing. Roof type, construction and
         ' covering must be set before this call.
-        neueDachzeichnung.Gestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(neueDachzeichnung)
+        neueDachzeichnung.BaseGestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(neueDachzeichnung)
         neueDachzeichnung.InitialisiereDach(neueDachzeichnung.Dachart, neueDachzeichnung.Dachflaeche)
 
         'IST FREIFLÄCHE / DACHDACHFLÄCHE
-        istFreiflaeche = generatordaten.Freiflaeche
+        istFreiflaeche = generatordaten.rbpFreiflaeche.Checked
         ' The free-area form and the roof form each have their own checkbox. Only the one matching
         ' the mode is read.
         istDachdachflaeche = CBool(IIf(istFreiflaeche, generatordaten.chkDachdachflaecheFreiflaeche.Checked, generatordaten.chkDachdachflaeche.Checked))
@@ -263,14 +263,14 @@ Partial Public Module ModPVscout
                     frmReset = New FrmDachzeichnungReset()
                     If AktuelleDachzeichnung.Dachart = Galnelio.Typ.Dachart.FASSADE Then
                         ' A facade has no roof options, so they are disabled in the dialog.
-                        frmReset.DeaktiviereDachoptionen()
+                        frmReset.istFassade()
                     End If
 
                     ' On Cancel none of the new data is applied. The mounting system sync below
                     ' still runs.
                     If frmReset.ShowDialog() = DialogResult.OK Then
                         AktuelleDachzeichnung.Azimut = neueDachzeichnung.Azimut
-                        AktuelleDachzeichnung.Dachflaeche.Azimut = neueDachzeichnung.Azimut
+                        AktuelleDachzeichnung.Azimut_grad = neueDachzeichnung.Azimut
                         AktuelleDachzeichnung.Neigung = neueDachzeichnung.Neigung
 
                         ' On a flat roof, the module layout is invalid if the edge-parallel
@@ -308,7 +308,7 @@ Partial Public Module ModPVscout
                         AktuelleDachzeichnung.StartPosition = neueDachzeichnung.StartPosition
 
                         ' Dachform zurücksetzen
-                        If frmReset.chkDachform.Checked Then
+                        If frmReset.chkDacheckpunkte.Checked Then
                             If AktuelleDachzeichnung.ListeDachEckpunkte IsNot Nothing Then
                                 AktuelleDachzeichnung.ListeDachEckpunkte.Clear()
                             End If
@@ -338,7 +338,7 @@ Partial Public Module ModPVscout
                             AktuelleDachzeichnung.Dachkonstruktion = neueDachzeichnung.Dachkonstruktion
                             AktuelleDachzeichnung.Sparrenbreite = breite
                             AktuelleDachzeichnung.Sparrenabstand = abstand
-                            AktuelleDachzeichnung.Dacheindeckung = DirectCast(generatordaten.cboDacheindeckung.SelectedValue, Galnelio.Typ.Dacheindeckung)
+                            AktuelleDachzeichnung.Dacheindeckung = DirectCast(generatordaten.cb_Dacheindeckung.SelectedItem, Galnelio.Typ.Dacheindeckung)
                             ' Here the metal roof flag follows the covering type (TRAPEZBLECH
                             ' only). The new drawing took it from the form flag instead.
                             If AktuelleDachzeichnung.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
@@ -346,13 +346,13 @@ Partial Public Module ModPVscout
                             Else
                                 AktuelleDachzeichnung.IstMetalldach = False
                             End If
-                            AktuelleDachzeichnung.RandabstandFirst = generatordaten.txtRandabstandFirst.getValueAsDecimal(0D)
-                            AktuelleDachzeichnung.RandabstandTraufe = generatordaten.txtRandabstandTraufe.getValueAsDecimal(0D)
+                            AktuelleDachzeichnung.RandabstandFirst = generatordaten.zbRandabstandOben.Value
+                            AktuelleDachzeichnung.RandabstandTraufe = generatordaten.zbRandabstandUnten.Value
                             AktuelleDachzeichnung.BelegungAktuell = False
                         End If
 
                         ' Module löschen
-                        If frmReset.chkModule.Checked OrElse modulbelegungUngueltig Then
+                        If frmReset.chkPVModule.Checked OrElse modulbelegungUngueltig Then
                             If AktuelleDachzeichnung.ListePVModule IsNot Nothing Then
                                 AktuelleDachzeichnung.ListePVModule.Clear()
                             End If
@@ -369,7 +369,7 @@ Partial Public Module ModPVscout
                         End If
 
                         ' Dachobjekte löschen
-                        If frmReset.chkDachobjekte.Checked OrElse modulbelegungUngueltig Then
+                        If frmReset.chkSperrflaechen.Checked OrElse modulbelegungUngueltig Then
                             If AktuelleDachzeichnung.ListeDachobjekte IsNot Nothing Then
                                 AktuelleDachzeichnung.ListeDachobjekte.Clear()
                             End If

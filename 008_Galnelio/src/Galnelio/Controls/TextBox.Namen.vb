@@ -20,6 +20,13 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der Text des Felds als Zahl; ein Text, der keine Zahl ist, gibt p_DefaultValue (wie TextBoxDescValueUnitLanguage).</summary>
+        Public Function getValueAsDouble(Optional ByVal p_DefaultValue As Double = 0) As Double
+            Dim result As Double
+            If Double.TryParse(Trim(Me.Text), result) Then Return result
+            Return p_DefaultValue
+        End Function
+
         ''' <summary>Zeigt p_text als Tooltip des Felds.</summary>
         Public Sub setToolTip(ByVal p_text As String)
             If m_ToolTip Is Nothing Then

@@ -614,6 +614,15 @@ Namespace PVscout.Dachzeichnung
         ''' Übernimmt Dachart, Abmessungen, Ziegelraster und Dachkonstruktion; die Größe der
         ''' Zeichnung ist Länge mal Höhe.
         ''' </summary>
+        ''' <summary>
+        ''' Legt das Dach der Dachart über seiner Fläche an (aus ModPVscout.2 nach dem Erzeugen der Eckpunkte): die Dachart
+        ''' und die Größe der Zeichnung (die Ausdehnung der Eckpunkte in mm).
+        ''' </summary>
+        Public Sub InitialisiereDach(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dachflaeche As SizeF)
+            Me.Dachart = p_Dachart
+            Me.Groesse = p_Dachflaeche
+        End Sub
+
         Public Sub DachzeichnungSetzen(p_Dachart As Galnelio.Typ.Dachart, p_Laenge As Single, p_Hoehe As Single, p_Periode_x As Integer, p_Rasterjustieren_x As Integer, p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion)
             Me.Dachart = p_Dachart
             Me.mw_length = p_Laenge
