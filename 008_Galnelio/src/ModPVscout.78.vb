@@ -189,7 +189,7 @@ Partial Public Module ModPVscout
     End Sub
 
     Friend Function CallInitVerschattung() As Boolean
-        Return InitVerschattung()
+        Return appVerschattung()
     End Function
 
     Friend Function CallAngebotsdatenAktiv() As Boolean
