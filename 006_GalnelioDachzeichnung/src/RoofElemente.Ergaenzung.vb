@@ -1216,7 +1216,12 @@ Partial Public Class RoofElemente
     Public Sub ZeichneAufstaenderung()
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet das Dach nach dem Übernehmen seiner Daten (AktualisiereDach) neu: das Bild des Dachs mit seinen Ebenen
+    ''' (UserRoofComplete.UpdateBackground); ohne Dach (parentRoof) nichts.
+    ''' </summary>
     Public Sub ZeichneDach(ByVal p1 As Object)
+        If parentRoof IsNot Nothing Then parentRoof.UpdateBackground()
     End Sub
 
     Public Sub ZeichneKabeltrassen()

@@ -44,6 +44,8 @@ Public Class Z1Test
                     Dim dachseite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
                     Assert.Same(ModPVscout.AktuelleDachzeichnung, dachseite.Roof1.DatenZeichnung)
                     Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dachseite.Roof1.DatenZeichnung.Dachart)
+                    ' ... und zeichnet es (vorher blieb die Zeichnung ohne Bild: ZeichneDach war leer, nichts zeichnete das Dach)
+                    Assert.NotNull(dachseite.Roof1.RoofElemente1.BackgroundPicture.Image)
                 End Using
             Finally
                 gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)

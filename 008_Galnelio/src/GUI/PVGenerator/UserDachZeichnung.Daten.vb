@@ -13,6 +13,8 @@ Partial Class UserDachZeichnung
             If value Is Nothing Then Return
             Me.Roof1.setDaten(value)
             Me.Roof1.AktualisiereDach(value)
+            ' drawn once its data are taken over, as after moving a roof point (RoofElemente.27: AktualisiereDach, then ZeichneDach)
+            Me.Roof1.RoofElemente1.ZeichneDach(value)
         End Set
     End Property
 
