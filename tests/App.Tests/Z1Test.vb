@@ -46,6 +46,9 @@ Public Class Z1Test
                     Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dachseite.Roof1.DatenZeichnung.Dachart)
                     ' ... und zeichnet es (vorher blieb die Zeichnung ohne Bild: ZeichneDach war leer, nichts zeichnete das Dach)
                     Assert.NotNull(dachseite.Roof1.RoofElemente1.BackgroundPicture.Image)
+                    ' die Menüleiste der Zeichnung (Jahresschatten, Zoom, ...) steht über ihr, nicht unter ihr verdeckt
+                    Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = dachseite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                    Assert.True(dachseite.Roof1.Top >= menue.Bottom)
                 End Using
             Finally
                 gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)

@@ -159,6 +159,9 @@ Partial Public Class UserMainFrame
             ' the roof drawing's menu bar stands above its drawing, and the main window answers its buttons
             menuUserDachzeichnung.Dock = DockStyle.Top
             userDachZeichnung1.Controls.Add(menuUserDachzeichnung)
+            ' the drawing fills the page below it, as below the page's own toolbar (ToolStrip1_VisibleChanged); anchored
+            ' at the top (init_roof) it lay over the menu bar, which no one could see or click
+            userDachZeichnung1.Roof1.Dock = DockStyle.Fill
             p_frmMain.addHandlers(menuUserDachzeichnung)
 
             userAbfrageParameter1 = New GUI.Auslegung.UserAbfrageParameter
