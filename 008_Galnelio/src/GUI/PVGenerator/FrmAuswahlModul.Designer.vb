@@ -1,6 +1,6 @@
 Namespace GUI.PVGenerator
 Partial Class FrmAuswahlModul
-    Inherits Galnelio.Forms.FrmBase
+    Inherits Global.FrmBase
 
     Friend WithEvents labArtikelnummer As Galnelio.Controls.Label
     Friend WithEvents labDescArtikelnummer As Galnelio.Controls.LabelLanguage
@@ -30,9 +30,9 @@ Partial Class FrmAuswahlModul
 
     Private Shared tt As New ToolTip()
 
-    Public Event PVModulChanged As PVModulChangedEventHandler
-    Public Event PVModuleHolen As PVModuleHolenEventHandler
-    Public Event PVModuleSelektieren As PVModuleSelektierenEventHandler
+    Public Event PVModulChanged As Global.FrmAuswahlModul.PVModulChangedEventHandler
+    Public Event PVModuleHolen As Global.FrmAuswahlModul.PVModuleHolenEventHandler
+    Public Event PVModuleSelektieren As Global.FrmAuswahlModul.PVModuleSelektierenEventHandler
 
 End Class
 End Namespace

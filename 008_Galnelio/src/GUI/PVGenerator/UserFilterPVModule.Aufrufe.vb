@@ -35,5 +35,9 @@ Partial Public Class UserFilterPVModule
         Me.buFilterLoeschen.Enabled = Me.comboFilterWaehlen.Items.Count > 0
     End Sub
 
+    ''' <summary>Der Textschlüssel, wie die Designer ihn setzen (GUI.Basis.UserAuswahlModul): gehaltener Wert.</summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Property TextLanguage As String
+
 End Class
 End Namespace

@@ -18,6 +18,13 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property PreviousControl As System.Windows.Forms.Control
 
+        ''' <summary>Ausrichtung und Textschlüssel, wie die Designer sie setzen (UserAuswahlModul): gehaltene Werte.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextAlign As System.Drawing.ContentAlignment
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TextLanguage As String
+
     End Class
 
 End Namespace

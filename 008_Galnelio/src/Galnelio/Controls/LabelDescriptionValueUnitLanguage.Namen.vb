@@ -419,6 +419,10 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der Schlüssel des Tooltips der Beschreibung, wie die Designer ihn setzen: gehaltener Wert.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property LanguageDescriptionTooltip As String
+
     End Class
 
 End Namespace

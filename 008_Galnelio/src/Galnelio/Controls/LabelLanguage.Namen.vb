@@ -118,6 +118,10 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der Schlüssel des Tooltips, wie die Designer ihn setzen: gehaltener Wert.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TooltipLanguage As String
+
     End Class
 
 End Namespace

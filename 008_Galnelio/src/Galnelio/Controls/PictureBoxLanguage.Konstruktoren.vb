@@ -13,6 +13,10 @@ Namespace Galnelio.Controls
             p_container.Add(Me)
         End Sub
 
+        ''' <summary>Der Schlüssel des Tooltips, wie die Designer ihn setzen: gehaltener Wert.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property TooltipLanguage As String
+
     End Class
 
 End Namespace
