@@ -189,7 +189,7 @@ Partial Public Class FrmMain : Inherits Form
         End If
 
         If Me.m_wizardTable(Me.m_wizardIndex).Length > 0 Then
-            If m_wizardTable(m_wizardIndex)(1) = "UserStoerobjekt" Then
+            If m_wizardTable(m_wizardIndex)(1) = "FrmStoerobjekt" Then
                 If DirectCast(CType(m_userFrame.ActiveControl, UserMainFrame).userDachZeichnung1?.Dachzeichnung?.RoofElemente, RoofElemente)?.ListePVModule?.Count > 0 Then
                     ' If the roof drawing already has PV modules, the steps in between are skipped
                     ' and the row five places ahead is shown. That row must exist in the table.

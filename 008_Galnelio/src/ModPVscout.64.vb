@@ -36,7 +36,7 @@ Partial Module ModPVscout
         navigationsItemListe.Add(MenuePunkt.Roof, New FirmenEinstellungen.NavigationsItem("Dachmaße", "FrmDach", False, "PVGenerator", ""))
         ' The fifth argument must match the caption of the Roof entry character for character.
         ' Renaming "Dachmaße" there without changing these dialog entries breaks the link.
-        navigationsItemListe.Add(MenuePunkt.AddDisturb, New FirmenEinstellungen.NavigationsItem("Verschattungshindernis", "UserStoerobjekt", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.AddDisturb, New FirmenEinstellungen.NavigationsItem("Verschattungshindernis", "FrmStoerobjekt", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.ModulAuswahl, New FirmenEinstellungen.NavigationsItem("Benutzermodule", "UserAuswahlModul", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Gestellsystem, New FirmenEinstellungen.NavigationsItem("Dachhaken", "FrmGestellsystem", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.AddModul, New FirmenEinstellungen.NavigationsItem("Benutzermodul", "UserModulfeld", True, "PVGenerator", "Dachmaße"))

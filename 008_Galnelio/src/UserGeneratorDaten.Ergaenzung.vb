@@ -222,7 +222,7 @@ Partial Public Class UserGeneratorDaten
     ''' Die Auswahl der maximalen Modulreihenzahl (schreibeWerteAufGui wählt darin den gespeicherten Wert als Text, sonst
     ''' den ersten Eintrag): die Reihenzahlen 1 bis 10.
     ''' </summary>
-    Private Shared Function dachartBild(ByVal p_Name As String) As System.Drawing.Bitmap
+    Friend Shared Function dachartBild(ByVal p_Name As String) As System.Drawing.Bitmap
         ' Platzhalter (die Bilder der Dacharten liegen nicht vor): ein helles Feld mit dem Namen der Dachart.
         Dim bild As New System.Drawing.Bitmap(48, 48)
         ' Mono gives a new bitmap the resolution 0, which getSchwarzWeisBild cannot copy (GDI+ InvalidParameter).

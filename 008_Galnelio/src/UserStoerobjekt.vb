@@ -65,6 +65,7 @@ Partial Public Class UserStoerobjekt
         m_HauptdachBreite_m = p_HauptdachBreite_m
         m_HauptdachTiefe_m = p_HauptdachTiefe_m
         m_HauptdachNeigung_grad = p_HauptdachNeigung_grad
+        InitializeComponent()
     End Sub
 
 End Class

@@ -598,6 +598,18 @@ Namespace Galnelio.Controls
             End Set
         End Property
 
+        ''' <summary>Der Textschlüssel der Beschriftung (UserStoerobjekt setzt ihn je Störobjektart), wie TextKeyDescription.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Beschriftung As String
+            Get
+                Return Me.TextKeyDescription
+            End Get
+            Set(ByVal value As String)
+                Me.TextKeyDescription = value
+            End Set
+        End Property
+
+
     End Class
 
 End Namespace
