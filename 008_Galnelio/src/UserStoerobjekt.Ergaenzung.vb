@@ -40,7 +40,7 @@ Partial Public Class UserStoerobjekt
         Me.cbBildDesStoerobjektsAnzeigen = New Galnelio.Controls.CheckBoxLanguage() With {.Location = New System.Drawing.Point(10, 298), .Size = New System.Drawing.Size(300, 20)}
         Me.buUebernehmen = New Galnelio.Controls.ButtonNavLanguage() With {.Name = "buUebernehmen", .Location = New System.Drawing.Point(10, 325), .Size = New System.Drawing.Size(160, 27), .Enabled = False}
         Me.labStoerobjektTitel.TextKey = "Verschattungshindernis"
-        Me.buUebernehmen.Text = Global.PVscout.Sprache.Sprache.getText("Übernehmen")
+        Me.buUebernehmen.TextKey = "Übernehmen"
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.labStoerobjektTitel, Me.flpDachobjekt, Me.lblstoerobjekt_Beschreibung, Me.labName, Me.txtName,
             Me.tbstoerobjekt11_Kaminabstand, Me.tbstoerobjekt9_Aufstaenderung, Me.tbstoerobjekt10_UEberstand_laenge, Me.tbstoerobjekt8_Aufstaenderung_Hoehe,
             Me.labStartpointX, Me.labStartpointY, Me.cbBildDesStoerobjektsAnzeigen, Me.buUebernehmen})
@@ -119,7 +119,7 @@ Partial Public Class UserStoerobjekt
 
     ''' <summary>
     ''' Legt das gewählte Störobjekt mit den Maßen der Felder (m) an der Startposition (m) auf das Dach der Dachzeichnung;
-    ''' ein runder Kamin ist so tief wie breit. Im Dialog (FrmStoerobjekt) schließt er danach, wenn das Objekt aufs Dach passt.
+    ''' ein runder Kamin ist so tief wie breit. Im Dialog (FrmStoerobjekt) schließt er danach, wenn das Objekt aufs Dach passt, sonst zeigt er die Meldung.
     ''' </summary>
     Private Sub buUebernehmen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim art As enumDisturbObjektType? = Me.GewaehlteArt()
@@ -143,8 +143,11 @@ Partial Public Class UserStoerobjekt
             m_HauptdachFirsthoehe_m, m_HauptdachBreite_m, m_HauptdachTiefe_m)
         Dim status As Galnelio.Controls.StatusMonitor.Objekt = CType(seite.AddPVDisturbObject(neuesObjekt), Galnelio.Controls.StatusMonitor.Objekt)
 
-        If TypeOf Me.ParentForm Is FrmStoerobjekt AndAlso Galnelio.Controls.StatusMonitor.Farbe.Equals(status.Farbe, Galnelio.Controls.StatusMonitor.Farbe.OK) Then
+        If Not TypeOf Me.ParentForm Is FrmStoerobjekt Then Exit Sub
+        If Galnelio.Controls.StatusMonitor.Farbe.Equals(status.Farbe, Galnelio.Controls.StatusMonitor.Farbe.OK) Then
             Me.ParentForm.DialogResult = System.Windows.Forms.DialogResult.OK
+        Else
+            CType(Me.ParentForm, FrmBase).setStatus(status.Message.ToString())
         End If
     End Sub
 
