@@ -31,6 +31,9 @@ Partial Public Class FrmMain
     End Sub
     Private Sub LanguageChanged(sender As Object)
         Me.setzeSprache(True)
+        ' The chosen language is stored in the settings, which the start reads (as FrmMain.16 does).
+        ModPVscout.g_SettingsApplication.Kultur = Galnelio.Sprache.Sprache.CurrentCultureInfo
+        ModPVscout.g_SettingsApplication.Save()
 
     End Sub
 

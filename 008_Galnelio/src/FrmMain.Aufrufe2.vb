@@ -263,6 +263,7 @@ Namespace LANDANEX
             Me.New()
             If Not String.IsNullOrEmpty(p_Titel) Then Me.Text = p_Titel
             If p_Icon IsNot Nothing Then Me.Icon = p_Icon
+            Me.labVersion.Text = Application.ProductVersion
         End Sub
     End Class
 End Namespace

@@ -640,6 +640,7 @@ Module ModPVscout
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
         Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
         AddStandortChanged(p_frmMain, New FrmMain.StandortChangedEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
+        AddSchreibeStandortAufGui(p_frmMain, New FrmMain.SchreibeStandortAufGuiEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
         AddLieferantChanged(p_frmMain, New FrmMain.LieferantChangedEventHandler(AddressOf g_dlgMain_UserStandort_LieferantChanged))
         Add_LeseKundenDatenVonGui(p_frmMain, New FrmMain.LeseKundenDatenVonGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_holeWerteVonGui))
         Add_SchreibeKundenDatenAufGui(p_frmMain, New FrmMain.SchreibeKundenDatenAufGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_SchreibeWerteAufGui))
