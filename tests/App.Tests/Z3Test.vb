@@ -79,4 +79,24 @@ Public Class Z3Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Hilfe > Info: das Infofenster zeigt die Programmversion (ihr Feld blieb leer) auf seinem Hintergrund.
+    ''' </summary>
+    <Fact>
+    Public Sub Info_zeigt_die_Programmversion()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Show()
+                hauptfenster.mIHilfeInfo.PerformClick()
+                Using info = System.Windows.Forms.Application.OpenForms.OfType(Of LANDANEX.FrmAbout)().Single()
+                    Assert.Equal(GetType(FrmMain).Assembly.GetCustomAttribute(Of AssemblyInformationalVersionAttribute)().InformationalVersion, info.labVersion.Text)
+                    Assert.NotNull(info.BackgroundImage)
+                End Using
+            End Using
+        End Using
+    End Sub
+
 End Class
