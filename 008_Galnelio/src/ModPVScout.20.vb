@@ -146,7 +146,7 @@ Partial Public Module ModPVscout
 			End If
 
 			HinweisStandortBerechnung(p_func, g_projekt, True)
-		Catch ex As Exception
+		Catch ex As System.Exception
 		End Try
 
 	End Sub

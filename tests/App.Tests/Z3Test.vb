@@ -21,7 +21,8 @@ Public Class Z3Test
     ''' Der Schritt "Standort" bei einem Projekt ohne Standort (keine Standortliste liegt bei): die
     ''' Maske holt die Werte des Projekts (SchreibeStandortAufGui hatte keinen Empfänger, die Maske
     ''' blieb leer), das Projekt bekommt den Vorgabestandort der Einstellungen (Land DE000), und die
-    ''' Maske zeigt seine Schneelastzone.
+    ''' Maske zeigt seine Schneelastzone; ein Neuladen der Maske (nach dem Internetupdate) beendet
+    ''' das Programm nicht (der Empfänger fing nur Lizenzfehler: Exception ist dort Galnelio.Lizenz.Exception).
     ''' </summary>
     <Fact>
     Public Sub Standortschritt_zeigt_den_Standort_des_Projekts()
@@ -39,6 +40,9 @@ Public Class Z3Test
                 Assert.NotNull(ModPVscout.g_projekt.Standort)
                 Assert.Equal("DE000", ModPVscout.g_projekt.Standort.Land)
                 Assert.Same(ModPVscout.g_projekt.Standort.Schneelastzone, seite.comboSchneelastzone.SelectedItem)
+                ' wie nach Hilfe > Internetupdate (setzeStandortListe): die Maske lädt neu, ohne dass
+                ' der Fehler des Vorgabestandorts (Kennung ohne Zonenteil) das Programm beendet
+                seite.ReloadMe()
             End Using
         End Using
     End Sub
