@@ -390,16 +390,9 @@ Partial Class UserGestellsystemCalnovia
 #Region "Von den Aufrufern abgeleitet"
     ' Die folgenden Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
 
-    ' Füllt die Gestellsystemtypen des Herstellers.
+    ' Füllt die Gestellsystemtypen des Herstellers, die zu Dachart und Eindeckung des Dachs passen.
     Private Sub GestellsystemtypenLaden()
-        Me.cBox_Gestellsystem.Items.Clear()
-        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In New PVscout.Gestellsystem.Gestellsystemtyp() {
-                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
-                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_AUFSTAENDERUNG, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID,
-                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_100, PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX,
-                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_FIXZ}
-            If typ IsNot Nothing Then Me.cBox_Gestellsystem.Items.Add(typ)
-        Next
+        Me.initGestellsystemtypen(CType(Me.Gestellsystem, FrmGestellsystem).Dachart, ModPVscout.getAktuellesDach().Dacheindeckung)
         If Me.cBox_Gestellsystem.Items.Count > 0 Then Me.cBox_Gestellsystem.SelectedIndex = 0
     End Sub
 
