@@ -41,9 +41,9 @@ Partial Class UserGestellsystemCalnovia
         ' as they were.
         If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX Then
             Me.pnlGestellsystemBauform.Visible = False
-            Me.SetzeBauformGestell(True)
+            Me.Rastermass_cBox_setSelectedIndex(True)
         ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG OrElse CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG Then
-            Me.SetzeBauformGestell(False)
+            Me.Rastermass_cBox_setSelectedIndex(False)
             Me.pnlGestellsystemBauform.Visible = True
         End If
 
