@@ -487,9 +487,11 @@ Partial Public Module ModPVscout
 
 #Region "Projekt, Gestell, Anschlussplan (ModPVscout.56, 58, 59, 61, 69)"
 
-    ' Written from its callers: when the mounting-system window opens, the formats it cannot lay are
+    ' Written from its callers: when the mounting-system window opens, it takes the roof, module and
+    ' system of the project and lists the makers (setAktiv), and the formats it cannot lay are
     ' marked in the status (as when it closes).
     Private Sub initFrmGestellsystem(ByVal p_frm As Object)
+        CallSetAktiv(p_frm)
         SetFormatStatus(p_frm, Nothing)
     End Sub
 

@@ -12,17 +12,21 @@ Public Class Z4Test
         p_Dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
         ModPVscout.g_projekt.Daecherliste.Add(p_Dach)
         ModPVscout.setzeSelektiertesDachID(p_Dach.ID)
-        Using dialog As New FrmGestellsystem()
-            dialog.Dachart = p_Dach.Dachart
-            dialog.PVModul = p_Dach.PVModul
-            dialog.Projekt = ModPVscout.g_projekt
-            dialog.setAktiv()
+        ' wie der Schritt "Dachhaken" ihn öffnet (UserSubNavItem.SetActive): mit dem Hauptfenster als
+        ' Argument, dann seine Ereignisse angehängt (die ihm Dach, Modul und Projekt geben)
+        Using l_Start As New W18Start(), hauptfenster As New FrmMain()
+            ModPVscout.g_dlgMain = hauptfenster
+            hauptfenster.initialisieren()
+            Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+            ModPVscout.addHandlerToWindowsForm(dialog)
             dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Calnovia)().Single()
             Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
             Assert.Contains(seite.comboGestellsystemTyp, seite.Controls.Cast(Of System.Windows.Forms.Control)())
             r_Typen = seite.comboGestellsystemTyp.Items.Cast(Of Object)().Select(Function(t) t.ToString()).ToArray()
             seite.comboGestellsystemTyp.SelectedItem = p_Typ
-            Return seite.erstelleGestellsystemVonGUI(True)
+            WaehleCalnovia = seite.erstelleGestellsystemVonGUI(True)
+            ModPVscout.removeHandlerToWindowsForm(dialog)
+            dialog.Dispose()
         End Using
     End Function
 

@@ -32,7 +32,7 @@ Partial Public Module ModPVscout
             End If
         End If
         r_sender.Standort = g_projekt.Standort
-        r_sender.Gestellsystem = g_Generator.Gestellsystem
+        r_sender.Gestellsystem = g_Generator.BaseGestellsystem
     End Sub
 
     ''' <summary>
