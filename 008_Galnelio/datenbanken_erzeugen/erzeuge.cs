@@ -39,11 +39,15 @@ class Erzeuge
     // x13 (issue 13): die zwei Windbleche der AluGrid-Aufständerung (10° und 15°), die die Tabelle
     // AluGrid_WindsafeBleche (Resources.resx) nennt, als Calnovia-Unterkonstruktion, wie
     // ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia sie liest.
+    // z4 (issue 13): dazu die zwei Modulauflager (Tabelle AluGrid_Modulauflage), die die Stückliste
+    // des AluGrid je Mittelklemme nennt.
     static void erzeugeCalnoviaUnterkonstruktion(string z)
     {
         var uk = new List<global::Calnovia.Artikel.Unterkonstruktion>();
         foreach (var nr in new[] { "AG-WS10", "AG-WS15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Windblech " + nr.Substring(5) + "°" });
+        foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
+            uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 

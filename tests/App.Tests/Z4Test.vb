@@ -33,7 +33,8 @@ Public Class Z4Test
     ''' <summary>
     ''' Flachdach mit Kiesschüttung: die Seite bietet die Calnovia-Flachdachsysteme an (ihre Liste
     ''' war leer, so baute OK immer die Aufständerung); AluGrid gewählt, legt das AluGrid seine
-    ''' Schienen. Das AluGrid braucht die mitgelieferte Calnovia-Unterkonstruktion (wie X13GestellsystemTest).
+    ''' Schienen und füllt die Stückliste (sie warf NullReference: die Tabelle der Modulauflager war
+    ''' leer). Das AluGrid braucht die mitgelieferte Calnovia-Unterkonstruktion (wie X13GestellsystemTest).
     ''' </summary>
     <Fact>
     Public Sub Calnovia_AluGrid_im_Dialog_gewaehlt_legt_seine_Schienen()
@@ -65,6 +66,15 @@ Public Class Z4Test
             ModPVscout.g_projekt = New Projekt()
             Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
             Assert.Equal(8, GestellsystemHerstellerTest.Lege(gewaehlt, bedarf, True).Count)
+            ' die Stückliste, wie die Dachzeichnung sie nach dem Legen bekommt (uebernehmeBedarfsliste):
+            ' je Mittelklemme ein Modulauflager des Winkels (10°, keine Wahl getroffen), AG-MA10
+            Dim gelegt = ModPVscout.getAktuellesDach()
+            gelegt.BedarfsListe = bedarf
+            Dim liste As Galnelio.Stueckliste.BillOfMaterials = Nothing
+            CType(gelegt.BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia).berechneStueckliste(gelegt, -1, liste)
+            Dim auflager = liste.Items.Single(Function(i) i.Artikel.Artikelnummer = "AG-MA10")
+            Assert.True(bedarf.AnzahlMittelklemmen_St > 0)
+            Assert.Equal(CDec(bedarf.AnzahlMittelklemmen_St), auflager.Anzahl)
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorherPfad)
             ModDatenbankCalnovia.resetDatenbanken()
