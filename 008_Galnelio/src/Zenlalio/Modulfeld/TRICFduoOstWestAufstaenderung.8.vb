@@ -188,7 +188,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
         For Each randModul In generatorEinheitenModule.Values
             ' The module is looked up again by Spalte and Reihe. The cast needs the module at that
             ' position to be a PVModulTRICF.
-            Dim pvModulRand As PVModulTRICF = CType(getModulAnPosition(randModul.Spalte, randModul.Reihe), PVModulTRICF)
+            Dim pvModulRand As PVModulTRICF = CType(getModulAnPosition(randModul.IndexSpalte, randModul.IndexReihe), PVModulTRICF)
             ' Moves one step up: Normal becomes Stoer and Stoer becomes Rand. Eck and Rand stay as
             ' they are.
             If pvModulRand.Bereich = BasisGestellZenlalio.Bereich.Normal Then

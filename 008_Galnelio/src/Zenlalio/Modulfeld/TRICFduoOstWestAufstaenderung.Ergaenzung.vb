@@ -33,6 +33,13 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ''' <summary>
+        ''' Das Modul des Feldes an Spalte und Reihe (IndexSpalte/IndexReihe, wie das Einteilen des Feldes sie setzt); Nothing, wenn dort keines liegt.
+        ''' </summary>
+        Private Function getModulAnPosition(ByVal p_Spalte As Integer, ByVal p_Reihe As Integer) As Galnelio.Dachzeichnung.Controls.PVModul
+            Return Me.PvModule.FirstOrDefault(Function(pvm) pvm.IndexSpalte = p_Spalte AndAlso pvm.IndexReihe = p_Reihe)
+        End Function
+
     End Class
 
 End Namespace
