@@ -264,6 +264,20 @@ Module ModDatenbank
                                        New Galnelio.Datentypen.ArtikelText("Triton", "Triton", "Triton", "Triton", "Triton"), _
                                        False, "Triton", "TritonNeige.svg")
         result.Add(st)
+        ' The three rail types the configuration screen offers (Schienentyp.GetSchienentypen), under the
+        ' database keys that class names.
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), _
+                                       New Galnelio.Datentypen.ArtikelText("TW1_45", "TW1_45", "TW1_45", "TW1_45", "TW1_45"), _
+                                       False, Renvotro.Typ.Schienentyp.c_Typ_Universal, "TW1_45")
+        result.Add(st)
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}), _
+                                       New Galnelio.Datentypen.ArtikelText("Nemesis", "Nemesis", "Nemesis", "Nemesis", "Nemesis"), _
+                                       False, Renvotro.Typ.Schienentyp.c_Typ_Medium, "Nemesis")
+        result.Add(st)
+        st = New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)(New Galnelio.Typ.Profilart() {Galnelio.Typ.Profilart.Modultraegerprofil}), _
+                                       New Galnelio.Datentypen.ArtikelText("Chronos", "Chronos", "Chronos", "Chronos", "Chronos"), _
+                                       False, Renvotro.Typ.Schienentyp.c_Typ_Chronos, "Chronos")
+        result.Add(st)
 
         Return result
 
