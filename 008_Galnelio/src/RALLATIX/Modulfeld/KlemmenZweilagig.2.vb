@@ -169,7 +169,7 @@ Partial Public Class KlemmenZweilagig
 
     End Sub
     Private Sub setzeGrundSchienenFrei()
-        GestellsystemFunktionen.setzeGrundSchienenFrei(GrundSchienen, PvModule, DachKonstruktionen, MaximaleBreite_m, MaximaleHoehe_m, Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(ModulausrichtungHochkant), Gestellsystem.SchienenbreiteZweindimensional_m, AbstandDK_cm, BreiteDK_cm, Gestellsystem.SchienenbreiteEindimensional_m, MinimaleBreiteDK_m, MinimaleLaengeDK_m, AbstandZweiterModultraeger_mm / 100, Skalierungsfaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, ModulausrichtungHochkant, 1, 0)
+        GestellsystemFunktionen.setzeGrundSchienenFrei(GrundSchienen, PvModule, DachKonstruktionen, MaximaleBreite_m, MaximaleHoehe_m, Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(ModulausrichtungHochkant), Gestellsystem.KragarmEindimensional_m, GeneratorFlaeche_m2, getHakenProQmTheoretisch(), Gestellsystem.SchienenbreiteZweindimensional_m, Links_m, Oben_m, BreiteDK_cm / 100, Skalierungsfaktor, RoofElemente, DachKonstruktionenAusrichtungVertikal, ModulausrichtungHochkant, 1, 0)
 
     End Sub
     Private Sub setzeGrundSchienen()

@@ -140,7 +140,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
 
         ' In VB, "/" always divides as floating point, so 5 cm becomes 0.05 m rather than 0. This
         ' matches the other _m arguments.
-        GestellsystemFunktionen.setzeGrundSchienenFrei(GrundSchienen, Me.PvModule, Me.DachKonstruktionen, Me.MaximaleBreite_m, Me.MaximaleHoehe_m, Me.Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(Me.ModulausrichtungHochkant), Me.Gestellsystem.SchienenbreiteZweindimensional_m, Me.BreiteDK_cm, Me.AbstandDK_cm, Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant), Me.ModulfeldLinks_m, Me.ModulfeldOben_m, Me.Randabstand_cm / 100, Me.Skalierungsfaktor, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, True, 1, 5)
+        GestellsystemFunktionen.setzeGrundSchienenFrei(GrundSchienen, Me.PvModule, Me.DachKonstruktionen, Me.MaximaleBreite_m, Me.MaximaleHoehe_m, Me.Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(Me.ModulausrichtungHochkant), Me.Gestellsystem.KragarmEindimensional_m, Me.GeneratorFlaeche_m2, Me.getHakenProQmTheoretisch(), Me.Gestellsystem.SchienenbreiteZweindimensional_m, Me.ModulfeldLinks_m, Me.ModulfeldOben_m, Me.BreiteDK_cm / 100, Me.Skalierungsfaktor, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, True, 1, 5)
 
     End Sub
 

@@ -127,21 +127,19 @@ Partial Public Class WasefixEinlegeSystemVertikal
 
     End Sub
     Private Sub setzeGrundSchienenFrei()
-        ' AbstandModulzuSchiene is divided by 100 here to match the neighbouring _m arguments,
-        ' while setzeBefestigungsmittel passes it unscaled.
         GestellsystemFunktionen.setzeGrundSchienenFrei(Me.GrundSchienen,
                                                        Me.PvModule,
                                                        Me.DachKonstruktionen,
                                                        Me.MaximaleBreite_m,
                                                        Me.MaximaleHoehe_m,
                                                        Me.Gestellsystem.MaximalerBefestigungsMittelabstandErsteDimension_m(Me.ModulausrichtungHochkant),
+                                                       Me.Gestellsystem.KragarmEindimensional_m,
+                                                       Me.GeneratorFlaeche_m2,
+                                                       Me.getHakenProQmTheoretisch(),
                                                        Me.Gestellsystem.SchienenbreiteZweindimensional_m,
-                                                       Me.BreiteDK_cm,
-                                                       Me.AbstandDK_cm,
-                                                       Me.Gestellsystem.Schienenueberstand_m,
-                                                       Me.MinimaleBreiteDkVertikal_m,
-                                                       Me.MinimaleBreiteDk_m,
-                                                       Me.AbstandModulzuSchiene / 100,
+                                                       Me.Links_m,
+                                                       Me.Oben_m,
+                                                       Me.BreiteDK_cm / 100,
                                                         Me.Skalierungsfaktor,
                                                         Me.RoofElemente,
                                                         Me.DachKonstruktionenAusrichtungVertikal,
