@@ -86,4 +86,35 @@ Public Class Z6Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' welvinex Wasefix (vertikales Einlegesystem, zweilagig), Module quer auf Sparren: eine freie
+    ''' Grundschiene, denn der Kragarm des Systems (0.3 m) ist größer als das halbe 40 cm hohe Feld;
+    ''' sie liegt in seiner Mitte (20 cm unter der Oberkante), 10 cm breit, über die 122 cm Feldbreite
+    ''' und je 5 cm Zugabe (132 cm ab -5 cm). Die Einlegeschienen laufen senkrecht an den Spaltenrändern
+    ''' (4), 10 cm breit (SchienenbreiteEindimensional_m), je 40 cm + 2 * Endklemmabstand + Toleranz lang.
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Wasefix_legt_Grund_und_Einlegeschienen()
+        Dim l_modul As New Galnelio.Artikel.PVModul()
+        l_modul.Laenge_mm = 600
+        l_modul.Breite_mm = 400
+        l_modul.Hersteller = "Test"
+        Dim l_schiene As New Global.welvinex.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon")
+        Dim l_basis As New PVscout.BaseGestellsystem.welvinex()
+        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, l_modul, 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
+                                      New Global.welvinex.Artikel.Haken(), l_schiene, 0, Global.welvinex.Typ.Befestigungsart.HUTKLEMMSTUECK)
+        Using l_fenster As New Form()
+            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul)
+
+            Dim l_oben_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Top_cm)
+            Dim l_grund = Assert.Single(l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.Grundschiene))
+            Assert.Equal(20.0F, l_grund.Top_cm + l_grund.RailSize.Height / 2 - l_oben_cm)
+            Assert.Equal(New SizeF(132, 10), l_grund.RailSize)
+            Assert.Equal(-5.0F, l_grund.Left_cm)
+            Dim l_einlege = l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.EINLEGESCHIENE)
+            Assert.Equal(4, l_einlege.Count)
+            Assert.All(l_einlege, Sub(s) Assert.True(s.RailSize.Width = 10 AndAlso s.RailSize.Height > 40))
+        End Using
+    End Sub
+
 End Class

@@ -183,8 +183,8 @@ Namespace welvinex.Modulfeld
 
 			GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(Me.PvModule, _
 																																						 Me.GrundSchienen, Me.EinlegeSchienen, _
-																																						 Me.RoofElemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, Dachkonstruktionen(0), _
-																																						 Me.BB, Modullaenge, Modulbreite, Me.PvModule, Me.RoofElemente)
+																																						 Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, _
+																																						 Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, Me.RoofElemente, Me.outofroof)
 		End Sub
 
 		''' <summary>

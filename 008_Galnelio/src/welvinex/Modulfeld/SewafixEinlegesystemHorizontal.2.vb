@@ -189,7 +189,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
     ''' Bestimmt die Gestellung der Einlegeschienen.
     ''' </summary>
     Private Sub setzeEinlegeschienen()
-        GestellsystemFunktionen.setzeSchienenEinlegeschienen(EinlegeSchienen, ModulSpaltenVonLinks, ModulReihenVonOben, Me.Gestellsystem.AbstandMittelschienen_cm, Me.Gestellsystem.AbstandModuleUnterkante_cm, Me.Skalierungsfaktor, Me.RoofElemente, True, Me.Gestellsystem.AnzahlSchienenJeEinlegeSchiene, CDbl(Me.Gestellsystem.AbstandModuleZuSchiene_cm(True)))
+        GestellsystemFunktionen.setzeSchienenEinlegeschienen(EinlegeSchienen, ModulSpaltenVonLinks, ModulReihenVonOben, Me.Gestellsystem.EndklemmAbstand_m, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Skalierungsfaktor, Me.RoofElemente, True, Me.Gestellsystem.Toleranz_m, Me.Gestellsystem.VertikalAbstand_m(Me.ModulausrichtungHochkant))
     End Sub
 
     ''' <summary>
@@ -226,15 +226,15 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     End If
                 End If
             Next
-            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, DkUnter, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.Randabstand_cm)
+            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, DkUnter, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.BreiteDK_cm)
         Else
-            GestellsystemFunktionen.setzeBefestigungspunkteFreiAufDk(Me.BefestigungsPunkte, Me.GrundSchienen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.Randabstand_cm, Me.Gestellsystem.GestellFeldAbstand_cm, Me.AbstandDK_cm, Me.Gestellsystem.MinBefestigungsMittelabstand_m(Me.ModulausrichtungHochkant), Me.BreiteDK_cm, Me.ModulAbstandHorizontal_m, Me.ModulAbstandVertikal_m)
+            GestellsystemFunktionen.setzeBefestigungspunkteFreiAufDk(Me.BefestigungsPunkte, Me.GrundSchienen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.BreiteDK_cm, Me.Gestellsystem.KragarmZweidimensional_m, Me.getHakenProQmTheoretisch(), Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant), Me.GeneratorFlaeche_m2, Me.getBreiteRandbereichVertikal_m(), Me.getHoeheRandbereichHorizontal_m())
         End If
 
         ' This selection runs after either placement branch, so it always thins out the points the
         ' chosen branch just produced. It reads the same BefestigungsPunkte and GrundSchienen
         ' lists.
-        GestellsystemFunktionen.selectiereBefestigungspunkte(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenMinRand_cm, Me.ModulAbstand_cm, Me.Gestellsystem.MinBefestigungsMittelabstand_m(Me.ModulausrichtungHochkant), Me.BreiteDK_cm, Me.ModulAbstandHorizontal_m, Me.ModulAbstandVertikal_m, False, True, False)
+        GestellsystemFunktionen.selectiereBefestigungspunkte(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.AbstandDK_cm, Me.getHakenProQmTheoretisch(), Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant), Me.GeneratorFlaeche_m2, Me.getBreiteRandbereichVertikal_m(), Me.getHoeheRandbereichHorizontal_m(), False, True, False)
 
     End Sub
 

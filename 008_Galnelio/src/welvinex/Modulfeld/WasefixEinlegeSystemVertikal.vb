@@ -179,13 +179,13 @@ Partial Public Class WasefixEinlegeSystemVertikal
         GestellsystemFunktionen.setzeSchienenEinlegeschienen(Me.EinlegeSchienen,
                                                              Me.ModulSpaltenVonLinks,
                                                              Me.ModulReihenVonOben,
-                                                             Me.Gestellsystem.MinimaleAbstandVertikal_cm,
-                                                             Me.Gestellsystem.MinimalerAbstandHorizontal_cm,
+                                                             Me.Gestellsystem.EndklemmAbstand_m,
+                                                             Me.Gestellsystem.SchienenbreiteEindimensional_m,
                                                              Me.Skalierungsfaktor,
                                                              Me.RoofElemente,
                                                              False,
-                                                             Me.Gestellsystem.MaxAnzahlModuleInReihe,
-                                                             CDbl(Me.Gestellsystem.BefestigungsWinkel_pi(True)))
+                                                             Me.Gestellsystem.Toleranz_m,
+                                                             Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant))
 
     End Sub
     Private Sub setzeBefestigungsmittel()
@@ -200,13 +200,13 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 Me.GrundSchienen,
                 Me.RoofElemente,
                 Me.DachKonstruktionenAusrichtungVertikal,
-                Me.AbstandModulzuSchiene,
-                Me.Gestellsystem.Schienenbreite_m,
-                Me.AbstandDK_cm,
-                Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant),
                 Me.BreiteDK_cm,
-                Me.MaximalerAbstandHorizontaleBefestigungspunkte_cm,
-                Me.MaximalerAbstandVertikaleBefestigungspunkte_cm)
+                Me.Gestellsystem.KragarmZweidimensional_m,
+                Me.getHakenProQmTheoretisch(),
+                Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant),
+                Me.GeneratorFlaeche_m2,
+                Me.getBreiteRandbereichVertikal_m(),
+                Me.getHoeheRandbereichHorizontal_m())
         Else
             Dim ModulReihen As List(Of Dachkonstruktion) = New List(Of Dachkonstruktion)
             ' Candidates come from every construction on the whole roof, not just from
@@ -229,7 +229,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
                 End If
                 ModulReihen.Add(dk)
             Next
-            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, ModulReihen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.AbstandModulzuSchiene)
+            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, ModulReihen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.BreiteDK_cm)
         End If
         ' Runs after either placement branch, so the points are always selected from what was set
         ' above.
@@ -237,12 +237,12 @@ Partial Public Class WasefixEinlegeSystemVertikal
                                             Me.GrundSchienen,
                                             Me.DachKonstruktionen,
                                             Me.RoofElemente,
-                                            Me.MaxVerschiebungAufDk_cm,
-                                            Me.MoeglicheModulbreiteSpalte_cm,
+                                            Me.AbstandDK_cm,
+                                            Me.HakenProQm,
                                             Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant),
-                                            Me.BreiteDK_cm,
-                                            Me.MaximalerAbstandHorizontaleBefestigungspunkte_cm,
-                                            Me.MaximalerAbstandVertikaleBefestigungspunkte_cm, False, True, False)
+                                            Me.GeneratorFlaeche_m2,
+                                            Me.getBreiteRandbereichVertikal_m(),
+                                            Me.getHoeheRandbereichHorizontal_m(), False, True, False)
 
     End Sub
 End Class
