@@ -117,4 +117,30 @@ Public Class Z6Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' welvinex Sewafix (waagrechtes Einlegesystem): die Einlegeschienen laufen waagrecht am oberen und
+    ''' unteren Rand der Modulreihe, ihre Mitten um den halben Modulabstand des Systems (3.2 cm / 2 = 1.6 cm)
+    ''' außerhalb der Reihe (-1.6 und 41.6 cm), 10 cm breit, lang 122 cm + 2 * 3.1 cm Endklemmabstand = 128.2 cm
+    ''' ab -3.1 cm.
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Sewafix_legt_Einlegeschienen_an_die_Reihenraender()
+        Dim l_modul As New Galnelio.Artikel.PVModul()
+        l_modul.Laenge_mm = 600
+        l_modul.Breite_mm = 400
+        l_modul.Hersteller = "Test"
+        Dim l_schiene As New Global.welvinex.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon")
+        Dim l_basis As New PVscout.BaseGestellsystem.welvinex()
+        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.Einlegesystem, l_modul, 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
+                                      New Global.welvinex.Artikel.Haken(), l_schiene, 0, Global.welvinex.Typ.Befestigungsart.HUTKLEMMSTUECK)
+        Using l_fenster As New Form()
+            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul)
+
+            Dim l_oben_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Top_cm)
+            Dim l_einlege = l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.EINLEGESCHIENE)
+            Assert.Equal({-1.6, 41.6}, l_einlege.Select(Function(s) Math.Round(s.Top_cm + s.RailSize.Height / 2 - l_oben_cm, 1)).ToArray())
+            Assert.All(l_einlege, Sub(s) Assert.Equal(New SizeF(128.2F, 10), s.RailSize))
+        End Using
+    End Sub
+
 End Class

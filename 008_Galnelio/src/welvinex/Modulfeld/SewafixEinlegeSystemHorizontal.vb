@@ -153,7 +153,7 @@ Namespace welvinex.Modulfeld
         End Function
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
-            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(Me.PvModule, Me.GrundSchienen, Me.EinlegeSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.DatenZeichnung.HochsickenAnzeigen, Me.DatenZeichnung.BaseGestellsystem.getRailClamp, Me.DachKonstruktionen.First.Dachlattenmassnahme, Me.vxsBefestigungsAbstad, Me.AuflastPunkteAbstandAchsenHoehe, Me.Auflastpunkte, Me.RoofElemente, Me.BefestigungsPunkte)
+            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenEinlegesystem(Me.PvModule, Me.GrundSchienen, Me.EinlegeSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, Me.RoofElemente, Me.outofroof)
         End Sub
 
         ''' <summary>
