@@ -144,7 +144,7 @@ Namespace RALLATIX.Modulfeld
             End If
 
             ' This uses the first roof construction, so DachKonstruktionen must not be empty here.
-            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
+            GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
 
             'verlängerte Module sind nicht mehr fehlerhaft
             For Each X_ As Galnelio.Dachzeichnung.Controls.PVModul In listeVerlaengern
@@ -183,7 +183,7 @@ Namespace RALLATIX.Modulfeld
 
         Protected Overrides Sub fehlerhafteModuleAufVerlaengernPruefen()
             'Modulfelder erzeugen-----------------------------------------------------------
-            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, maxAbstandDachziegelhaken, DachKonstruktionen(0).sparrenuntereichkante, DatenZeichnung.GestellTyp, verhältnisKLOderModul, Flaechenverwendung, RoofElemente, columnName)
+            GestellsystemFunktionen.fehlerhafteModuleAufVerlaengernPruefenKreuzverbund(PvModule, GrundSchienen, ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, outofroof)
 
         End Sub
 
