@@ -24,7 +24,7 @@ Public Class Z6Test
     ''' Sparrendach 1800 x 1100 mm, Sparren 8 cm breit bei 20, 80 und 140 cm; zwei Module (600 x 400 mm)
     ''' quer nebeneinander ab der unteren linken Ecke; legt das System des Modulfelds wie die Dachzeichnung.
     ''' </summary>
-    Private Shared Function LegeQuer(ByVal p_Fenster As Form, ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Modul As Galnelio.Artikel.PVModul) As RoofElemente
+    Private Shared Function LegeQuer(ByVal p_Fenster As Form, ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Modul As Galnelio.Artikel.PVModul, Optional ByVal r_Felder As List(Of IModulFeld) = Nothing) As RoofElemente
         Dim l_dach As New UserRoofComplete()
         p_Fenster.Controls.Add(l_dach)
         Dim l_daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
@@ -55,6 +55,7 @@ Public Class Z6Test
             l_feld.setzeGestellsystem()
             l_feld.setzeGestellsystemInRoofelemente(l_roof, l_bedarf)
         Next
+        If r_Felder IsNot Nothing Then r_Felder.AddRange(l_felder)
         Return l_roof
     End Function
 
@@ -104,7 +105,8 @@ Public Class Z6Test
         l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, l_modul, 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
                                       New Global.welvinex.Artikel.Haken(), l_schiene, 0, Global.welvinex.Typ.Befestigungsart.HUTKLEMMSTUECK)
         Using l_fenster As New Form()
-            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul)
+            Dim l_felder As New List(Of IModulFeld)
+            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul, l_felder)
 
             Dim l_oben_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Top_cm)
             Dim l_grund = Assert.Single(l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.Grundschiene))
@@ -114,6 +116,9 @@ Public Class Z6Test
             Dim l_einlege = l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.EINLEGESCHIENE)
             Assert.Equal(4, l_einlege.Count)
             Assert.All(l_einlege, Sub(s) Assert.True(s.RailSize.Width = 10 AndAlso s.RailSize.Height > 40))
+            ' Schienen am linken Feldrand verlängern (Dachmenü): läuft ohne Ausnahme durch
+            Dim l_links = l_roof.ListePVModule.OrderBy(Function(m) m.Left_cm).First()
+            Assert.Null(Record.Exception(Sub() Assert.Single(l_felder).schienenVerlaengern(l_links, Galnelio.Typ.Richtung.LINKS)))
         End Using
     End Sub
 
@@ -134,12 +139,16 @@ Public Class Z6Test
         l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.Einlegesystem, l_modul, 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
                                       New Global.welvinex.Artikel.Haken(), l_schiene, 0, Global.welvinex.Typ.Befestigungsart.HUTKLEMMSTUECK)
         Using l_fenster As New Form()
-            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul)
+            Dim l_felder As New List(Of IModulFeld)
+            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul, l_felder)
 
             Dim l_oben_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Top_cm)
             Dim l_einlege = l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.EINLEGESCHIENE)
             Assert.Equal({-1.6, 41.6}, l_einlege.Select(Function(s) Math.Round(s.Top_cm + s.RailSize.Height / 2 - l_oben_cm, 1)).ToArray())
             Assert.All(l_einlege, Sub(s) Assert.Equal(New SizeF(128.2F, 10), s.RailSize))
+            ' Schienen am oberen Feldrand verlängern (Dachmenü): läuft ohne Ausnahme durch
+            Dim l_oben = l_roof.ListePVModule.OrderBy(Function(m) m.Left_cm).First()
+            Assert.Null(Record.Exception(Sub() Assert.Single(l_felder).schienenVerlaengern(l_oben, Galnelio.Typ.Richtung.OBEN)))
         End Using
     End Sub
 

@@ -130,9 +130,9 @@ Namespace welvinex.Modulfeld
 			' setzeGestellsystem, this method does not check the count.
 			GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengertePvms, _
 																														p_Richtung, GrundSchienen, EinlegeSchienen, _
-																														Me.RoofElemente.GesamteDachkonstruktionAufDach, Rechtwinklig, TraufeStehtSenkrecht, _
-																														Dachkonstruktionen(0), Me.BB, Modullaenge, Modulbreite, _
-																														Me.PvModule, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms)
+																														Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, _
+																														Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, _
+																														Me.RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms)
 
 			For Each pvm As PVModul In verlaengertePvms
 				pvm.VerlaengertRichtigkeit = False

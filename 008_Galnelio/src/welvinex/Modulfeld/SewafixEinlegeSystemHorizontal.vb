@@ -108,7 +108,7 @@ Namespace welvinex.Modulfeld
 
             ' First throws if DachKonstruktionen is empty, so this needs at least one roof
             ' construction.
-            GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengerbareModule, p_Richtung, Me.GrundSchienen, Me.EinlegeSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.DatenZeichnung.HochsickenAnzeigen, Me.DatenZeichnung.BaseGestellsystem.getRailClamp, Me.DachKonstruktionen.First.Dachlattenmassnahme, Me.vxsBefestigungsAbstad, Me.AuflastPunkteAbstandAchsenHoehe, Me.Auflastpunkte, Me.RoofElemente, Me.nachLinksVerlaengertePvms, Me.nachRechtsVerlaengertePvms, Me.nachUntenVerlaengertePvms, Me.nachObenVerlaengertePvms)
+            GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengerbareModule, p_Richtung, Me.GrundSchienen, Me.EinlegeSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, Me.RoofElemente, Me.nachLinksVerlaengertePvms, Me.nachRechtsVerlaengertePvms, Me.nachUntenVerlaengertePvms, Me.nachObenVerlaengertePvms)
 
             ' Modules handled by the extension are no longer flagged as faulty.
             For Each m As PVModul In verlaengerbareModule
