@@ -78,6 +78,13 @@ Namespace Galnelio.Auslegung.Kombination
         Public Property Fixiert As Boolean
 
         ''' <summary>Der Eigenverbrauchsanteil der Kombination (die Eigenverbrauchsquote).</summary>
+        ''' <summary>Geschrieben nach den Aufrufern (ModPVScout.72.vb): mindestens ein Wechselrichter der Kombination nimmt einen Speicher (seine Liste kombinierbarer Speicher ist nicht leer).</summary>
+        Public ReadOnly Property WechselrichterEnthaeltKompatiblenpvspeicher As Boolean
+            Get
+                Return Global.ModPVscout.HatKombinationWrMitIntegriertenSpeicher(Me)
+            End Get
+        End Property
+
         Public Shared Function getAnteilEinspeisungUndEigenverbrauch(ByVal p_Kombination As Data, ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, ByVal p_Waehrungsfaktor As Decimal) As Double
             If p_Kombination Is Nothing Then Return 0.0
             Return p_Kombination.getEigenverbrauchsquote()
