@@ -215,9 +215,9 @@ Partial Public Module ModPVscout
             Dim s_key As String
 
             For Each dach In getDachInfoListe()
-                ' Roofs with the same tilt and orientation share one key, e.g. 30\-\180, and only
-                ' the first entry is kept.
-                s_key = dach.Neigung & "\-\" & dach.Ausrichtung
+                ' Roofs with the same tilt and orientation share one key, e.g. 30|180 (the key the
+                ' yield calculation and getTemperatrurarray use), and only the first entry is kept.
+                s_key = dach.Neigung & "|" & dach.Ausrichtung
                 ' A single roof without data discards the whole result.
                 If getEinstrahlungsHaefigkeitenarray(g_projekt.Standort.ID, g_projekt.Standort.IDKomplett, CInt(dach.Neigung), CInt(dach.Ausrichtung)) Is Nothing Then
                     Return Nothing

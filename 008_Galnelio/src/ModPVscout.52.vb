@@ -203,11 +203,12 @@ Partial Public Module ModPVscout
 
         Try
 
-            ' Only the first combination is passed on. In every other case Nothing is passed, so
-            ' the wiring view receives an empty value.
+            ' Only the chosen combination (the one the strings on the roof and the cabling belong
+            ' to) is passed on. In every other case Nothing is passed, so the wiring view receives
+            ' an empty value.
             If g_projekt.defaultKombination IsNot Nothing Then
                 If g_projekt.Kombinationen(0) IsNot Nothing Then
-                    data = g_projekt.Kombinationen(0)
+                    data = g_projekt.defaultKombination
                     CType(func, GUI.Auslegung.UserVerkabelung.schreibeWerte).Invoke(data)
                     Exit Sub
                 End If

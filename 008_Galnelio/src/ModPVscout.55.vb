@@ -366,15 +366,21 @@ Partial Public Module ModPVscout
                 lItem.Laenge = 1.0
                 lCounter = lCounter + 1
                 lVerlust.Add(lverschaltung.calcVerlusteModul(lItem, p_startId, p_endId, lIndex))
-                ' The temperature and irradiance tables are looked up by orientation and tilt
-                ' joined as text. For example, orientation 180 and tilt 30 give the key "18030".
-                ' If a key is missing, the Dictionary lookup throws KeyNotFoundException.
+                ' The temperature and irradiance tables are looked up by tilt and orientation
+                ' as both tables are keyed (getTemperatrurarray, getEinstrahlungsHaeufigkeitenarray):
+                ' tilt 30 and orientation 180 give "30|180". Without the site's climate data
+                ' (no site, or no data for the roof) the route's loss is worked out without them.
+                Dim lKlimaSchluessel As String = lverschaltung.getNeigung(lIndex) & "|" & lverschaltung.getAusrichtung(lIndex)
+                Dim lTemperaturen As List(Of Double) = Nothing
+                Dim lEinstrahlung As List(Of Integer) = Nothing
+                If lverTemparaturArr IsNot Nothing Then lverTemparaturArr.TryGetValue(lKlimaSchluessel, lTemperaturen)
+                If lEinstrahlungsArr IsNot Nothing Then lEinstrahlungsArr.TryGetValue(lKlimaSchluessel, lEinstrahlung)
                 lKabelVerlust.Add(CDbl(calcEnergieverluste_ProzentproMeterinkWh(lverschaltung, _
                                                                                lItem, _
                                                                                p_startId, _
                                                                                p_endId, _
-                                                                               lverTemparaturArr(lverschaltung.getAusrichtung(lIndex) & "" & lverschaltung.getNeigung(lIndex)), _
-                                                                               lEinstrahlungsArr(lverschaltung.getAusrichtung(lIndex) & "" & lverschaltung.getNeigung(lIndex)), _
+                                                                               lTemperaturen, _
+                                                                               lEinstrahlung, _
                                                                                lIndex)))
             Next
 

@@ -132,7 +132,7 @@ Public Class Y17Test
                         Assert.Equal(klemmen(strang - 1).AnzModuleProString, dach.ListePVModule.FindAll(Function(m) m.StrangNummerFortlaufend = s).Count)
                     Next
 
-                    ' Die Seite Verkabelung legt je Strang eine Strecke vom Wechselrichter zu den Modulen:
+                    ' Die Seite Verkabelung legt je Strang der gewählten Verschaltung eine Strecke vom Wechselrichter zu den Modulen:
                     ' Solarkabel 6 mm² (der erste passende Querschnitt zum Modul, ModPVscout.53) zu 10 m.
                     hauptfenster.ShowUserCtrl("userVerkabelung1", False)
                     Dim ver As Verschaltung = ModPVscout.g_projekt.Kombination(0).getVerschaltungen(False)(0)
@@ -140,7 +140,7 @@ Public Class Y17Test
                     Assert.Equal(1, listen.Count)
                     Assert.Equal(Galnelio.Typ.PerepherieIndex.WR.getWert(), listen(0).StartIndex)
                     Assert.Equal(Galnelio.Typ.PerepherieIndex.PV.getWert(), listen(0).EndIndex)
-                    Assert.Equal(2, listen(0).Count)
+                    Assert.Equal(ver.ArrAnschlussklemmen.getAnzahlStraenge, listen(0).Count)
                     For Each strecke As Galnelio.Interface.Elektrik.IStrecke In listen(0).Strecken
                         Assert.Equal(6D, strecke.Kabel.Nennquerschnitt_mm2)
                         Assert.Equal(10.0, strecke.EinfacheLaenge_m)

@@ -27,16 +27,16 @@ Partial Public Module ModPVscout
         Dim verschaltung As Verschaltung
 
         'Vorhandene Verkabelung nicht überschreiben
-        If Not CType(g_projekt.Kombinationen(0), Kombination.Data).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung Is Nothing Then
+        If Not g_projekt.defaultKombination.getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung Is Nothing Then
             ' Defaults are written only when Verkabelung or its KabelStrecken is Nothing. A
             ' Verkabelung that exists with KabelStrecken still Nothing gets the default runs as
             ' well.
-            If Not CType(g_projekt.Kombinationen(0), Kombination.Data).getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStrecken Is Nothing Then Exit Sub
+            If Not g_projekt.defaultKombination.getVerschaltungen(False)(p_VerschaltungsIndex).Verkabelung.KabelStrecken Is Nothing Then Exit Sub
         End If
 
-        ' Only Kombinationen(0) is read. Other combinations never get default cabling from this
-        ' routine.
-        verschaltung = CType(g_projekt.Kombinationen(0), Kombination.Data).getVerschaltungen(False)(p_VerschaltungsIndex)
+        ' Only the chosen combination (defaultKombination, the one the cabling page shows) is
+        ' read. Other combinations never get default cabling from this routine.
+        verschaltung = g_projekt.defaultKombination.getVerschaltungen(False)(p_VerschaltungsIndex)
 
         ' MV2 is tested only inside the MV1 branch. An MV2 without a valid MV1 is treated as if
         ' there were no distributor at all.
@@ -53,7 +53,7 @@ Partial Public Module ModPVscout
                         'MV zu MV
                         sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV1, PerepherieIndex.MV2, defaultStringLength, verschaltung.MV2.Nummer, verschaltung.MV2.AnzahlList)
                         'MV zu YST
-                        If CType(g_projekt.Kombinationen(0), Kombination.Data).getVerschaltungen(False)(p_VerschaltungsIndex).AnschlussklemmeDCF.Anzahl Mod 2 <> 0 Then
+                        If g_projekt.defaultKombination.getVerschaltungen(False)(p_VerschaltungsIndex).AnschlussklemmeDCF.Anzahl Mod 2 <> 0 Then
                             ' An odd AnschlussklemmeDCF.Anzahl passes one more Y-connector than
                             ' YST.Nummer. For example, with 5 terminals and YST.Nummer 2, three
                             ' runs are requested. The same parity rule appears in every branch

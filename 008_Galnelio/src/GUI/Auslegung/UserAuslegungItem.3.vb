@@ -45,6 +45,7 @@ Partial Public Class UserAuslegungItem
 
         Me.InitializeComponent()
         Me.verbindeStufenbilder()
+        Me.erzeugeBeschriftungen()
 
         ' UserPaint with AllPaintingInWmPaint and DoubleBuffer makes the control draw itself in
         ' one buffered pass, so redraws do not flicker.

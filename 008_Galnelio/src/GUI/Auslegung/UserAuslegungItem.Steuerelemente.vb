@@ -21,6 +21,21 @@ Partial Public Class UserAuslegungItem
         picStufe5 = pbSpalte10
     End Sub
 
+    ' Die Beschriftungen der Zeile (UserAuslegungItem.2.vb), an die die Verkabelungszeile ihre
+    ' Klicks hängt und in die setTitle schreibt: kein Designer legt sie an, so warf jede
+    ' Darstellung der Verkabelungszeile (NullReference) und die Seite Verkabelung blieb leer.
+    Private Sub erzeugeBeschriftungen()
+        labKombination = New Galnelio.Controls.LabelLanguage
+        labKombinationNummer = New Galnelio.Controls.Label
+        labPVModuleInfo = New Galnelio.Controls.LabelLanguage
+        labWRInfo = New Galnelio.Controls.LabelLanguage
+        labDCFInfo = New Galnelio.Controls.LabelLanguage
+        labMV1Info = New Galnelio.Controls.LabelLanguage
+        labMV2Info = New Galnelio.Controls.LabelLanguage
+        labYSteckerInfo = New Galnelio.Controls.LabelLanguage
+        labWR = New Galnelio.Controls.Label
+    End Sub
+
     ' Die Namen, unter denen die Teile der Zeile und der Verkabelungszeile die Bilder der Stufen
     ' lesen.
     Protected ReadOnly Property pbZeichnung As Galnelio.Controls.PictureBox

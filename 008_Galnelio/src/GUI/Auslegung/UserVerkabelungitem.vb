@@ -158,6 +158,7 @@ Partial Public Class UserVerkabelungitem
 
         'zeichnen eines StringWRs
         With Me
+            .erzeugeKabelStreckenItems()
             .hideAllVerkabelungMenuItems()
             .m_kabelStrecke1Item.Visible = True
 
