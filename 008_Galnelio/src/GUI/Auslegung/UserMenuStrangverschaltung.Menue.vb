@@ -33,5 +33,34 @@ Partial Public Class UserMenuStrangverschaltung
         End Get
     End Property
 
+    ' Geschrieben nach den Aufrufern (UserMenuStrangverschaltung.3.vb, init_menuLeiste): die Fläche hinter
+    ' den Symbolen, die auf die Breite des Menüs gezogen und mit dem Verlauf hinterlegt wird: die
+    ' Symbolleiste (wie UserMenuDachzeichnung ihre iconLeiste hinterlegt).
+    Private ReadOnly Property Panel1 As System.Windows.Forms.Control
+        Get
+            Return Me.iconLeiste
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Der Farbverlauf der Leiste (init_menuLeiste): gehaltener Wert, aus, bis ihn jemand setzt (wie
+    ''' UserMenuDachzeichnung.FarbverlaufAktiv); seine Farben sind die der Schaltflächen des Programms.
+    ''' </summary>
+    Private NotInheritable Class Darstellung
+        Public Shared Property Farbverlauf As Boolean
+
+        Public Shared Function FarbverlaufAktiv() As Boolean
+            Return Farbverlauf
+        End Function
+
+        Public Shared Function FarbeVerlaufOben() As System.Drawing.Color
+            Return Global.Style.Color.Button.getButtonBackColor()
+        End Function
+
+        Public Shared Function FarbeVerlaufUnten() As System.Drawing.Color
+            Return Global.Style.Color.Button.getButtonBackColorBottom()
+        End Function
+    End Class
+
 End Class
 End Namespace
