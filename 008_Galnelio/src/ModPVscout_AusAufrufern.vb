@@ -650,6 +650,19 @@ Partial Public Module ModPVscout
         Return m_ErweiterteAnsicht
     End Function
 
+    ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.2.vb): the colour of a marked
+    ' value (red, as the storage list marks it); the manufacturer-neutral view, which hides the
+    ' battery's maker and name: a held switch, off (False) as no setting holds it.
+    Public Function getMarkierungsfarbe() As System.Drawing.Color
+        Return System.Drawing.Color.Red
+    End Function
+
+    Private m_Herstellerneutral As Boolean
+
+    Public Function isHerstellerneutral() As Boolean
+        Return m_Herstellerneutral
+    End Function
+
     Public Function isFarbmarkierungAktiv() As Boolean
         Return m_FarbmarkierungAktiv
     End Function

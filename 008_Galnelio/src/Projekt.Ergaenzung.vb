@@ -390,6 +390,13 @@ Partial Public Class Projekt
             End Get
         End Property
         Public Property registrySubOrder As String = String.Empty
+        ' GUI/Auslegung/UserAuslegungAlternative.2.vb: the calculation mode handed to
+        ' Kombination.Data.getLeistungsverhaeltnis (which reads none); Nothing, the default mode.
+        Public Shared ReadOnly Property BerechnungsmodusKonfiguration As Object
+            Get
+                Return Nothing
+            End Get
+        End Property
     End Class
     Public ReadOnly Property MyConfig As New Konfiguration
 

@@ -109,8 +109,8 @@ Namespace GUI.Auslegung
                         ' yield) come first, so every later index is two higher than in the Else
                         ' branch. Keep both branches in step.
                         If ModPVscout.g_SettingsApplication.ZeigeErtragsprognose Then
-                            additem(4) = Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_KombinationsList.getKombinationen()(itemix), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAusrichtungsarray()).ToString("N2")
-                            additem(5) = Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_KombinationsList.getKombinationen()(itemix), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAusrichtungsarray()).ToString("N2")
+                            additem(4) = Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_KombinationsList.getKombinationen()(itemix), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()).ToString("N2")
+                            additem(5) = Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_KombinationsList.getKombinationen()(itemix), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()).ToString("N2")
                             additem(6) = m_KombinationsList.getKombinationen()(itemix).getPhasenschieflast(False).ToString("N2")
                             additem(7) = CStr(m_KombinationsList.getKombinationen()(itemix).AnzahlWechselrichter)
 
@@ -167,7 +167,7 @@ Namespace GUI.Auslegung
                                 ' The bounds are exclusive, so exactly 0.4 or 0.8 is not
                                 ' highlighted. Highlighting also requires coloured marking to be
                                 ' enabled.
-                                If (quote < 0.4 OrElse quote > 0.8) AndAlso ModPVscout.isFarbigeMarkierung() Then
+                                If (quote < 0.4 OrElse quote > 0.8) AndAlso ModPVscout.isFarbmarkierungAktiv() Then
                                     lblQuote.ForeColor = ModPVscout.getMarkierungsfarbe()
                                 End If
                                 lblQuote.Padding = New Padding(3)
@@ -184,8 +184,8 @@ Namespace GUI.Auslegung
 
                                 ' itemix + 1 equals the displayed row number.
                                 Me.lvAlternativen.AddEmbeddedControl(lblQuote, listitem, listitem.SubItems(13), 13, itemix + 1, DockStyle.Right)
-                                Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonDetails(itemix + 1), listitem, listitem.SubItems(14), 14, itemix + 1, DockStyle.Fill)
-                                Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonDiagramm(itemix + 1), listitem, listitem.SubItems(15), 15, itemix + 1, DockStyle.Fill)
+                                Me.lvAlternativen.AddEmbeddedControl(Me.getDetailButtonMitAkku(itemix + 1), listitem, listitem.SubItems(14), 14, itemix + 1, DockStyle.Fill)
+                                Me.lvAlternativen.AddEmbeddedControl(Me.getDetailButtonVerbrauch(itemix + 1), listitem, listitem.SubItems(15), 15, itemix + 1, DockStyle.Fill)
                                 Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonUebernehmen(itemix + 1), listitem, listitem.SubItems(16), 16, itemix + 1, DockStyle.Fill)
                             Else
                                 .AddRange(additem)
@@ -231,7 +231,7 @@ Namespace GUI.Auslegung
                                 lblQuote.ForeColor = Me.lvAlternativen.ForeColor
                                 Dim quote As Double = m_KombinationsList.getKombinationen()(itemix).CosPhi
                                 lblQuote.Text = quote.ToString("N2")
-                                If (quote < 0.4 OrElse quote > 0.8) AndAlso ModPVscout.isFarbigeMarkierung() Then
+                                If (quote < 0.4 OrElse quote > 0.8) AndAlso ModPVscout.isFarbmarkierungAktiv() Then
                                     lblQuote.ForeColor = ModPVscout.getMarkierungsfarbe()
                                 End If
                                 lblQuote.Padding = New Padding(3)
@@ -247,8 +247,8 @@ Namespace GUI.Auslegung
                                 .AddRange(additem)
 
                                 Me.lvAlternativen.AddEmbeddedControl(lblQuote, listitem, listitem.SubItems(11), 11, itemix + 1, DockStyle.Right)
-                                Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonDetails(itemix + 1), listitem, listitem.SubItems(12), 12, itemix + 1, DockStyle.Fill)
-                                Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonDiagramm(itemix + 1), listitem, listitem.SubItems(13), 13, itemix + 1, DockStyle.Fill)
+                                Me.lvAlternativen.AddEmbeddedControl(Me.getDetailButtonMitAkku(itemix + 1), listitem, listitem.SubItems(12), 12, itemix + 1, DockStyle.Fill)
+                                Me.lvAlternativen.AddEmbeddedControl(Me.getDetailButtonVerbrauch(itemix + 1), listitem, listitem.SubItems(13), 13, itemix + 1, DockStyle.Fill)
                                 Me.lvAlternativen.AddEmbeddedControl(Me.erstelleButtonUebernehmen(itemix + 1), listitem, listitem.SubItems(14), 14, itemix + 1, DockStyle.Fill)
                             Else
                                 .AddRange(additem)

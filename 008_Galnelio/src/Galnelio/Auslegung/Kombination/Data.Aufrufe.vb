@@ -50,6 +50,23 @@ Namespace Galnelio.Auslegung.Kombination
             End Get
         End Property
 
+        ' Geschrieben nach den Aufrufern (GUI/Auslegung/UserAuslegungAlternative.2.vb, Alternativenliste):
+        ' die Kombination wird abgeregelt, wenn die Einspeisung begrenzt ist (Abregelungsfaktor unter 1, wie
+        ' ModPVscout.71 es prüft), und ihr Leistungsfaktor ist der an ihren Verschaltungen eingestellte.
+        Public ReadOnly Property IstAbgeregelt As Boolean
+            Get
+                Return Global.ModPVscout.getAbriegelungsfaktor() < 1.0
+            End Get
+        End Property
+
+        Public ReadOnly Property CosPhi As Double
+            Get
+                Dim verschaltungen As List(Of Verschaltung) = getVerschaltungen(False)
+                If verschaltungen Is Nothing OrElse verschaltungen.Count = 0 OrElse verschaltungen(0) Is Nothing Then Return 1.0
+                Return CDbl(verschaltungen(0).CosPhi_Eingestellt)
+            End Get
+        End Property
+
     End Class
 
 End Namespace
