@@ -51,12 +51,16 @@ Namespace Galnelio.Auslegung
             Return liste
         End Function
 
-        ' Written from its callers (ModPVscout.55, per metre of route): the power lost on a cable route of
-        ' the tracker p_Index in W, P = I²·R with the modules' MPP current and the route's resistance.
+        ' Written from its callers (ModPVscout.55, per metre of route): the voltage drop on a cable route of
+        ' the tracker p_Index as a share of the string voltage, I·R / U at the modules' MPP, which the
+        ' cabling dialog (FrmVerkabelung.setSpannungsabfallUndEnergieverluste) multiplies by the length and
+        ' by 100 and marks red above 1 %.
         Public Function calcVerlusteModul(ByVal p_Strecke As Galnelio.Auslegung.Verkabelung.Strecke, ByVal p_startId As Object, ByVal p_endId As Object, ByVal p_Index As Integer) As Double
             If p_Strecke Is Nothing OrElse Me.getPVModulAnMPPT(p_Index) Is Nothing Then Return 0
-            Dim strom_A As Double = CDbl(Me.getPVModulAnMPPT(p_Index).Impp_A)
-            Return strom_A * strom_A * CDbl(p_Strecke.getWiderstand_Ohm())
+            Dim modul As Galnelio.Artikel.PVModul = Me.getPVModulAnMPPT(p_Index)
+            Dim spannung_V As Double = CDbl(modul.Umpp_V) * Me.getModuleProStringAmMPPT(p_Index)
+            If spannung_V <= 0 Then Return 0
+            Return CDbl(modul.Impp_A) * CDbl(p_Strecke.getWiderstand_Ohm()) / spannung_V
         End Function
 
     End Class

@@ -112,11 +112,13 @@ Public Class Z7Test
                     ' Ohne Standort hat das Projekt keine Klimadaten (getTemperatrurarray gibt Nothing).
                     Dim kabel As List(Of Galnelio.Auslegung.Verkabelung.Strecke) = Nothing
                     Dim verluste As Dictionary(Of Integer, List(Of Double)) = Nothing
+                    Dim spannungsabfall As Dictionary(Of Integer, List(Of Double)) = Nothing
                     Dim ver As Verschaltung = Nothing
                     Dim rueckgabe As New GUI.Auslegung.UserVerkabelungitem.schreibeGueltigeKabel(
                         Sub(u, k, liste, s, e, modulVerluste, kabelVerluste, v)
                             kabel = k
                             verluste = kabelVerluste
+                            spannungsabfall = modulVerluste
                             ver = v
                         End Sub)
                     hauptfenster.userVerkabelung_holeGueltigeKabelAusDatenbank_click(zeile, rueckgabe, 0, Galnelio.Typ.PerepherieIndex.WR, Galnelio.Typ.PerepherieIndex.PV)
@@ -136,6 +138,10 @@ Public Class Z7Test
                     Assert.Equal(0.030962, verluste(0)(vier), 6)
                     Assert.Equal(0.020641, verluste(0)(sechs), 6)
                     Assert.Equal(New Double() {0, 0}, verluste(1).ToArray())
+                    ' Der Spannungsfall je Meter als Anteil der Strangspannung (der Dialog nimmt ihn mal Länge
+                    ' mal 100 und färbt über 1 % rot): derselbe Wert ohne den Faktor 100, 10 m 4 mm² also 0,31 %.
+                    Assert.Equal(0.00030962, spannungsabfall(0)(vier), 8)
+                    Assert.Equal(0.00020641, spannungsabfall(0)(sechs), 8)
                 End Using
             Finally
                 feld.SetValue(Nothing, Nothing)
