@@ -247,6 +247,36 @@
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListeOverview, Me.lvListeImportExport, Me.lvListeCopy, Me.lv_WRKompatiblitaet, Me.comboSystemArt, Me.comboAktuell, Me.tb_Hersteller, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_Artikelnummer, Me.tb_MaxZyklen, Me.tb_MaxEntladeLesitung, Me.tb_MaxLadeLesitung, Me.tb_ETAEntladen, Me.tb_ETALaden, Me.tb_DOD, Me.tb_Kapazitaet, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buLaenderfreigabe, Me.buCopy, Me.buExport, Me.buImport, Me.buEditNichtEigenePVSpeicher, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultPVSpeicher, Me.buReset, Me.buCloseCopy, Me.bu_WRKompatilitaet, Me.buNone, Me.labAktuell, Me.labSystemArt, Me.upSuche, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.buDelete, Me.buNew, Me.buUebernehmen, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_WRKompatiblitaet, Me.WRWirkungsgrad, Me.WRCount, Me.tb_BetriebsspannungsStart, Me.tb_BetriebsspannungsEnde, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.cb_PSAction, Me.cb_PSCount, Me.TabContainerDatensaetze, Me.tabBetriebsdaten, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkMaxLadeleistung, Me.chkMaxEntladeleistung, Me.chkNotstrom, Me.chkPvLadung, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Batterietyp, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.TextBoxDescValueUnit_Garantie, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher, Me.lvPVSpeicherImportExport, Me.btSuchen, Me.txtLaenderFreigabe, Me.cb_Drehstromfaehig}
             Me.Controls.Add(ctrl)
         Next
+        ' Die Steuerelemente rufen ihre Handler (die Teile der Klasse nennen kein Handles).
+        AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
+        AddHandler Me.buSave.VisibleChanged, AddressOf Me.buSave_VisibleChanged
+        AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
+        AddHandler Me.buLoeschen.Click, AddressOf Me.buLoeschen_Click
+        AddHandler Me.buCopy.Click, AddressOf Me.buCopy_Click
+        AddHandler Me.buExport.Click, AddressOf Me.buExport_Click
+        AddHandler Me.buImport.Click, AddressOf Me.buImport_Click
+        AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
+        AddHandler Me.buDefaultPVSpeicher.Click, AddressOf Me.buDefaultModul_Click
+        AddHandler Me.buEditNichtEigenePVSpeicher.Click, AddressOf Me.buEditNichtEigenePVspeicher_Click
+        AddHandler Me.buLaenderfreigabe.Click, AddressOf Me.buLaenderfreigabe_Click
+        AddHandler Me.bu_WRKompatilitaet.Click, AddressOf Me.bu_WRKompatilitaet_Click
+        AddHandler Me.buNone.Click, AddressOf Me.buNone_Click
+        AddHandler Me.cb_PVSWRSet.CheckedChanged, AddressOf Me.cb_PVSWRSet_CheckedChanged
+        AddHandler Me.cb_WRKompatiblitaet.CheckedChanged, AddressOf Me.cb_WRKompatiblitaet_CheckedChanged
+        AddHandler Me.cbBeachteMaxStrangstrom.CheckedChanged, AddressOf Me.cbBeachteMaxStrangstrom_CheckedChanged
+        AddHandler Me.cbBeachteMaxStrangSpannung.CheckedChanged, AddressOf Me.cbBeachteMaxStrangSpannung_CheckedChanged
+        AddHandler Me.comboSystemArt.SelectedIndexChanged, AddressOf Me.comboSystemArt_SelectedIndexChanged
+        AddHandler Me.lv_WRKompatiblitaet.DrawItem, AddressOf Me.lv_WRKompatiblitaet_DrawItem
+        AddHandler Me.lv_WRKompatiblitaet.DrawColumnHeader, AddressOf Me.lv_WRKompatiblitaet_DrawColumnHeader
+        AddHandler Me.lv_WRKompatiblitaet.VisibleChanged, AddressOf Me.lv_WRKompatiblitaet_VisibleChanged
+        AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
+        AddHandler Me.lvListeOverview.DoubleClick, AddressOf Me.lvListeOverview_DoubleClick
+        AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
+        AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
+        AddHandler Me.rbCopy.CheckedChanged, AddressOf Me.p_Copy
+        AddHandler Me.rbExport.CheckedChanged, AddressOf Me.p_ImportExport
+        AddHandler Me.rbBenutzerListe.CheckedChanged, AddressOf Me.p_Overview
+        AddHandler Me.FormClosing, AddressOf Me.FrmPVModule_FormClosing
     End Sub
 
 End Class

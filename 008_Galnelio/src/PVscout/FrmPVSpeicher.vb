@@ -130,8 +130,8 @@ Partial Public Class FrmPVSpeicher
 
     Private Sub comboSystemArt_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ' Object.Equals compares the boxed selected value and tolerates Nothing.
-        If Object.Equals(Me.comboSystemArt.SelectedValue, PVSpeicherBerechnungssystem.AC_SYSTEM) Then
+        ' Object.Equals compares the boxed selected entry (the list holds the enum values) and tolerates Nothing.
+        If Object.Equals(Me.comboSystemArt.SelectedItem, PVSpeicherBerechnungssystem.AC_SYSTEM) Then
             ' For AC systems the string voltage limit is switched off before its box is locked.
             Me.cbBeachteMaxStrangSpannung.Checked = False
             Me.cbBeachteMaxStrangSpannung.Enabled = False
