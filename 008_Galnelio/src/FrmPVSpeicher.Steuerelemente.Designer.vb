@@ -268,7 +268,6 @@
         AddHandler Me.comboSystemArt.SelectedIndexChanged, AddressOf Me.comboSystemArt_SelectedIndexChanged
         AddHandler Me.lv_WRKompatiblitaet.DrawItem, AddressOf Me.lv_WRKompatiblitaet_DrawItem
         AddHandler Me.lv_WRKompatiblitaet.DrawColumnHeader, AddressOf Me.lv_WRKompatiblitaet_DrawColumnHeader
-        AddHandler Me.lv_WRKompatiblitaet.VisibleChanged, AddressOf Me.lv_WRKompatiblitaet_VisibleChanged
         AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
         AddHandler Me.lvListeOverview.DoubleClick, AddressOf Me.lvListeOverview_DoubleClick
         AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
