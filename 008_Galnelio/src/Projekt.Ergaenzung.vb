@@ -519,7 +519,7 @@ Partial Public Class Projekt
 
     ''' <summary>
     ''' Stecker oder Buchse des Anschlusssystems aus der Datenbank der Verbindungen (Projekt.11, calcbuchsenundStecker);
-    ''' dieselbe Suche wie in Projekt.12, das noch nicht im Build ist.
+    ''' dieselbe Suche wie in Projekt.12 (ausgelassen: seine andere Fassung von calcbuchsenundStecker steht in Projekt.11).
     ''' </summary>
     Private Shared Function getVerbindung(ByVal p_Anschluss As Galnelio.Typ.Anschluss, ByVal p_Steckertyp As Galnelio.Typ.Stecker) As Galnelio.Artikel.Verbindung
         Return ModPVscout.getVerbindungAusDB(p_Anschluss, p_Steckertyp)
