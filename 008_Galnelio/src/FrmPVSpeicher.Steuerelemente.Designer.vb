@@ -196,6 +196,10 @@
         Me.ComboBoxZuordnung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZuordnung", .Visible = False}
         Me.cboStromwert = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboStromwert", .Visible = False}
         Me.cboSystem = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboSystem", .Visible = False}
+        ' schreibeWerte wählt in ihnen den Stromwert (Entscheidung) und das Berechnungssystem des Speichers und setzt
+        ' sie beim Leeren auf den ersten Eintrag: dieselben Werte in derselben Folge wie fillComboboxen (JA, AC zuerst).
+        Me.cboStromwert.Items.AddRange(New Object() {Galnelio.Typ.Entscheidung.JA, Galnelio.Typ.Entscheidung.NEIN})
+        Me.cboSystem.Items.AddRange(New Object() {Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM, Galnelio.Typ.PVSpeicherBerechnungssystem.DC_SYSTEM})
         Me.cb_PSAction = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSAction", .Visible = False}
         Me.cb_PSCount = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSCount", .Visible = False}
         Me.TabContainerDatensaetze = New System.Windows.Forms.TabPage() With {.Name = "TabContainerDatensaetze", .Visible = False}

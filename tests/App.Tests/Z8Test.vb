@@ -27,4 +27,25 @@ Public Class Z8Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' "Zurücksetzen" in the storage editor (buReset, schreibeWerte(Nothing)) empties the fields and puts the
+    ''' current-value and system choices back on their first entry (JA, AC); it threw while both lists were empty.
+    ''' </summary>
+    <Fact>
+    Public Sub PVSpeicherEditor_ZuruecksetzenLeertDieFelder()
+        Using l_Start As New W18Start()
+            Using l_Frm As New FrmPVSpeicher(Nothing, "", New List(Of Galnelio.Artikel.PvSpeicher), New List(Of Galnelio.Artikel.PvSpeicher), New List(Of Galnelio.Artikel.Wechselrichter), New List(Of PVscout.Artikel.Wechselrichter), New Galnelio.Artikel.PvSpeicher, Function(p_Text) p_Text)
+                l_Frm.txtHersteller.Text = "Hersteller Z8"
+                l_Frm.cboSystem.SelectedIndex = 1
+
+                l_Frm.buReset.PerformClick()
+
+                Assert.Equal(String.Empty, l_Frm.txtHersteller.Text)
+                Assert.Equal(Of Object)(Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM, l_Frm.cboSystem.SelectedItem)
+                Assert.Equal(Of Object)(Galnelio.Typ.Entscheidung.JA, l_Frm.cboStromwert.SelectedItem)
+                Assert.False(l_Frm.HasChanged)
+            End Using
+        End Using
+    End Sub
+
 End Class
