@@ -29,12 +29,12 @@ Partial Public Class UserGeneratorDaten
     ''' <summary>
     ''' RadioButtonDachartChanged liest die Dachart aus den Knöpfen rbnDachArt*, die Seite zeigt die Bildknöpfe rbp*: der
     ''' zur gewählten Dachart passende rbnDachArt*-Knopf wird mitgewählt (Schlepp- und Dreieckdach haben keinen; ohne
-    ''' Bildknopf wird keiner gewählt).
+    ''' Bildknopf wird keiner gewählt). Flach- und Krüppelwalmdach bleiben ohne: ihre Vorgaben (setDefaultFlachdach,
+    ''' setDefaultKrueppelwalmdach) setzen numModulausrichtung auf CDec des Texts "Nach Süden ausgerichtet" und werfen.
     ''' </summary>
     Private Sub waehleDachartknopf(ByVal p_Bildknopf As Galnelio.Controls.RadioButton.RadioButtonPicture)
         Dim knoepfe As New Dictionary(Of Galnelio.Controls.RadioButton.RadioButtonPicture, Galnelio.Controls.RadioButton.RadioButtonLanguage) From {
-            {rbpSatteldach, rbnDachArtSattel}, {rbpPultdach, rbnDachArtPult}, {rbpWalmdach, rbnDachArtWalm},
-            {rbpKrueppelwalmdach, rbnDachArtKrueppelwalm}, {rbpFlachdach, rbnDachartFlach}}
+            {rbpSatteldach, rbnDachArtSattel}, {rbpPultdach, rbnDachArtPult}, {rbpWalmdach, rbnDachArtWalm}}
         For Each knopf As Galnelio.Controls.RadioButton.RadioButtonLanguage In knoepfe.Values
             knopf.Checked = p_Bildknopf IsNot Nothing AndAlso knoepfe.ContainsKey(p_Bildknopf) AndAlso knoepfe(p_Bildknopf) Is knopf
         Next

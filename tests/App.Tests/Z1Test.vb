@@ -56,4 +56,37 @@ Public Class Z1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein Dach mit Modulen wird ohne Rückfrage (FrmDachzeichnungReset) ersetzt, wenn die Seite "Spitzenleistung"
+    ''' zwischen Flachdach und geneigtem Dach wechselt (ModPVscout.2): vom belegten Walmdach zum Flachdach steht danach
+    ''' das neue, leere Flachdach im Projekt.
+    ''' </summary>
+    <Fact>
+    Public Sub Wechsel_zum_Flachdach_ersetzt_das_belegte_Dach_ohne_Rueckfrage()
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    seite.setAktiv()
+                    seite.rbpWalmdach.Checked = True
+                    ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+
+                    seite.rbpFlachdach.Checked = True
+
+                    Assert.Equal(Galnelio.Typ.Dachart.FLACHDACH, ModPVscout.AktuelleDachzeichnung.Dachart)
+                    Assert.Empty(ModPVscout.AktuelleDachzeichnung.ListePVModule)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
 End Class
