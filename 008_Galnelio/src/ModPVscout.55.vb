@@ -434,7 +434,12 @@ Partial Public Module ModPVscout
     End Sub
 
     Private Sub HandlerToFrmAuswahlModul(ByVal p_add As Boolean, ByVal p_frm As Object)
-
+        ' The dialog opened from the navigation gets its manufacturers and the modules of the database as the program
+        ' settings fill it (FrmProgrammSetting.buAktuellesPVM_Click); it was shown with both lists empty.
+        If p_add Then
+            initModulHersteller(CType(p_frm, FrmAuswahlModul).cobModulHersteller)
+            CType(p_frm, FrmAuswahlModul).userAuswahlModul.setData(CType(p_frm, FrmAuswahlModul).cobModulHersteller.SelectedItem, getPVModulDatabase().ToList())
+        End If
     End Sub
 
 #End Region

@@ -37,7 +37,7 @@ Partial Module ModPVscout
         ' The fifth argument must match the caption of the Roof entry character for character.
         ' Renaming "Dachmaße" there without changing these dialog entries breaks the link.
         navigationsItemListe.Add(MenuePunkt.AddDisturb, New FirmenEinstellungen.NavigationsItem("Verschattungshindernis", "FrmStoerobjekt", True, "PVGenerator", "Dachmaße"))
-        navigationsItemListe.Add(MenuePunkt.ModulAuswahl, New FirmenEinstellungen.NavigationsItem("Benutzermodule", "UserAuswahlModul", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.ModulAuswahl, New FirmenEinstellungen.NavigationsItem("Benutzermodule", "FrmAuswahlModul", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Gestellsystem, New FirmenEinstellungen.NavigationsItem("Dachhaken", "FrmGestellsystem", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.AddModul, New FirmenEinstellungen.NavigationsItem("Benutzermodul", "UserModulfeld", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Komplettsystem, New FirmenEinstellungen.NavigationsItem("Gesamtsystem", "FrmKomplettsystem", True, "PVGenerator", "Dachmaße"))

@@ -10,7 +10,8 @@ Public Class Z2Test
     ''' <summary>
     ''' Der Schritt "Verschattungshindernis" öffnet den Dialog FrmStoerobjekt so, wie UserSubNavItem.SetActive ihn anlegt
     ''' (vorher nannte der Schritt "UserStoerobjekt", ein Panel, das SetActive nicht anlegen konnte, und das Panel hatte
-    ''' keine Steuerelemente): Kamin gewählt, Position 6,5 m / 3,8 m, Übernehmen legt einen eckigen Kamin mit den
+    ''' keine Steuerelemente; ButtonNavLanguage gab den Klick nicht an sein Click weiter): Kamin gewählt, Position
+    ''' 6,5 m / 3,8 m, Übernehmen legt einen eckigen Kamin mit den
     ''' Vorgaben der Art (0,6 m x 0,6 m, 1 m hoch) auf das Dach von 18 m x 11 m, und der Dialog schließt.
     ''' </summary>
     <Fact>
@@ -40,7 +41,7 @@ Public Class Z2Test
                     panel.labStartpointX.Value = 6.5D
                     panel.labStartpointY.Value = 3.8D
                     Assert.True(panel.buUebernehmen.Enabled)
-                    GetType(UserStoerobjekt).GetMethod("buUebernehmen_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, New Object() {Nothing, EventArgs.Empty})
+                    panel.buUebernehmen.PerformClick()
 
                     Dim kamin As Galnelio.Dachzeichnung.Data.KaminEckig = seite.Roof1.getDatenDachzeichnung(seite.Roof1.DachDaten, False, True).ListeDachobjekte.OfType(Of Galnelio.Dachzeichnung.Data.KaminEckig)().Single()
                     Assert.Equal(New Decimal() {0.6D, 0.6D, 1D}, New Decimal() {kamin.a_Breite_m, kamin.b_Tiefe_m, kamin.h_Hoehe_m})

@@ -49,7 +49,7 @@ Public Class ButtonNavLanguage
 
 #End Region
 
-    Private Sub ButtonNavLanguage_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonNavLanguage_Click(sender As Object, e As EventArgs) Handles MyBase.Click
         RaiseEvent Click(sender, e)
     End Sub
 

@@ -28,7 +28,7 @@ Partial Public Class FrmStoerobjekt
         m_HauptdachBreite_m = p_HauptdachBreite_m
         m_HauptdachTiefe_m = p_HauptdachTiefe_m
         m_HauptdachNeigung_grad = p_HauptdachNeigung_grad
-        Me.userStoerObjekt = New UserStoerobjekt(p_parent, p_HauptdachFirsthoehe_m, p_HauptdachBreite_m, p_HauptdachTiefe_m, p_HauptdachNeigung_grad)
+        Me.userStoerObjekt = New UserStoerobjekt(p_parent, p_HauptdachFirsthoehe_m, p_HauptdachBreite_m, p_HauptdachTiefe_m, p_HauptdachNeigung_grad) With {.Location = New System.Drawing.Point(0, 30)}
         Me.Controls.Add(Me.userStoerObjekt)
     End Sub
 
