@@ -51,4 +51,40 @@ Public Class Z2Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Schritt "Benutzermodule" öffnet den Dialog FrmAuswahlModul, wie UserSubNavItem.SetActive ihn anlegt und
+    ''' addHandlerToWindowsForm ihn vorbereitet (vorher nannte der Schritt "UserAuswahlModul", ein Panel, das SetActive
+    ''' nicht als Dialog zeigen konnte, und der Dialog blieb leer): er zeigt die Hersteller der Moduldatenbank und die
+    ''' Module des gewählten Herstellers.
+    ''' </summary>
+    <Fact>
+    Public Sub Benutzermodule_ZeigtDieModuleDerDatenbank()
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim katalog As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", privat)
+        Dim zweite As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVForum", privat)
+        Dim vorherKatalog As Object = katalog.GetValue(Nothing)
+        Dim vorherZweite As Object = zweite.GetValue(Nothing)
+        Try
+            katalog.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {
+                New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller A", .Pmpp_W = 400, .Aktiv = True},
+                New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller B", .Pmpp_W = 370, .Aktiv = True}})
+            zweite.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul))
+            Using l_Start As New W18Start()
+                Using hauptfenster As New FrmMain()
+                    Dim schritt As FirmenEinstellungen.NavigationsItem = ModPVscout.c_FirmenEinstellungen.menuePunkte.Cast(Of FirmenEinstellungen.NavigationsItem)().Single(Function(p) p.ctrlTextKey = "Benutzermodule")
+                    Using dialog As FrmAuswahlModul = CType(Activator.CreateInstance(GetType(FrmMain).Assembly.GetType(schritt.ctrlName), hauptfenster, False), FrmAuswahlModul)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+
+                        Assert.Equal(New Object() {"Hersteller A", "Hersteller B"}, dialog.comboModulhersteller.Items.Cast(Of Object)().ToArray())
+                        Dim gezeigt As Galnelio.Artikel.PVModul = dialog.comboModul.Items.Cast(Of Galnelio.Artikel.PVModul)().Single()
+                        Assert.Equal(dialog.comboModulhersteller.SelectedItem, gezeigt.Hersteller)
+                    End Using
+                End Using
+            End Using
+        Finally
+            katalog.SetValue(Nothing, vorherKatalog)
+            zweite.SetValue(Nothing, vorherZweite)
+        End Try
+    End Sub
+
 End Class
