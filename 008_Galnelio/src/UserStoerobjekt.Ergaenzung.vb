@@ -45,7 +45,7 @@ Partial Public Class UserStoerobjekt
             Me.tbstoerobjekt11_Kaminabstand, Me.tbstoerobjekt9_Aufstaenderung, Me.tbstoerobjekt10_UEberstand_laenge, Me.tbstoerobjekt8_Aufstaenderung_Hoehe,
             Me.labStartpointX, Me.labStartpointY, Me.cbBildDesStoerobjektsAnzeigen, Me.buUebernehmen})
         Me.Name = "UserStoerobjekt"
-        Me.Size = New System.Drawing.Size(560, 360)
+        Me.Size = New System.Drawing.Size(560, 340)
         AddHandler Me.picKamin.CheckedChanged, AddressOf Me.picKamin_CheckedChanged
         AddHandler Me.picRundkamin.CheckedChanged, AddressOf Me.picRundkamin_CheckedChanged
         AddHandler Me.picDachfenster.CheckedChanged, AddressOf Me.picDachfenster_CheckedChanged
