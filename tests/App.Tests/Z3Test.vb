@@ -49,8 +49,8 @@ Public Class Z3Test
 
     ''' <summary>
     ''' Einstellungen > Sprache: die im Menü des Hauptfensters gewählte Sprache (Englisch) steht in
-    ''' den beim nächsten Start gelesenen Einstellungen (vorher wurde sie nur umgestellt, nie
-    ''' gespeichert, und der Neustart kam in der alten Sprache).
+    ''' den beim nächsten Start gelesenen Einstellungen, und der Start stellt sie ein (vorher wurde
+    ''' sie nur umgestellt, nie gespeichert, und der Neustart kam in der alten Sprache).
     ''' </summary>
     <Fact>
     Public Sub Gewaehlte_Sprache_gilt_nach_dem_Neustart()
@@ -75,6 +75,12 @@ Public Class Z3Test
                 ModPVscout.g_SettingsApplication = New Galnelio.Settings()
                 ModPVscout.g_SettingsApplication.ReadSettings()
                 Assert.Equal("en-GB", ModPVscout.g_SettingsApplication.CultureInfo.Name)
+                ' der Startschritt der Sprache (vorher rief ihn niemand) stellt sie ein
+                Galnelio.Sprache.Sprache.CurrentCultureInfo = New Globalization.CultureInfo("de-DE")
+                Using splash As New LANDANEX.FrmSplash(Nothing, Nothing)
+                    GetType(LANDANEX.FrmSplash).GetMethod("MehrsprachlichkeitSetzen", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(splash, Nothing)
+                End Using
+                Assert.Equal("en-GB", Galnelio.Sprache.Sprache.CurrentCultureInfo.Name)
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", altAnwenderdaten)
                 Galnelio.Sprache.Sprache.CurrentCultureInfo = alteKultur

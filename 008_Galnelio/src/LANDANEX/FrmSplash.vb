@@ -215,7 +215,7 @@ Public Class FrmSplash
         Return True
     End Function
 
-    Private Function MehrsprachlichkeitSetzen() As Boolean
+    Protected Overrides Function MehrsprachlichkeitSetzen() As Boolean
 
         Galnelio.Sprache.Sprache.readLanguageFile(g_SettingsApplication.CultureInfo)
 

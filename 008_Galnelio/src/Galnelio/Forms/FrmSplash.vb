@@ -54,6 +54,11 @@ Namespace Galnelio.Forms
 
 #Region "Startschritte"
 
+        ''' <summary>Die Sprache der gelesenen Einstellungen einstellen.</summary>
+        Protected Overridable Function MehrsprachlichkeitSetzen() As Boolean
+            Return True
+        End Function
+
         Public Overridable Function HardwareIDsEinlesen() As Boolean
             Return True
         End Function
@@ -104,6 +109,7 @@ Namespace Galnelio.Forms
             MyBase.OnLoad(e)
 
             Dim schritte As New List(Of Func(Of Boolean)) From {
+                AddressOf MehrsprachlichkeitSetzen,
                 AddressOf HardwareIDsEinlesen,
                 AddressOf AnwenderdatenVerschieben,
                 AddressOf DefaultStandorteKopieren,
