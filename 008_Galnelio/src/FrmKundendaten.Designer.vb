@@ -44,12 +44,12 @@ Partial Class FrmKundendaten
         'panDummyTop
         '
         Me.panDummyTop.BackgroundImage = CType(resources.GetObject("panDummyTop.BackgroundImage"), System.Drawing.Image)
-        Me.panDummyTop.Size = New System.Drawing.Size(674, 37)
+        Me.panDummyTop.Size = New System.Drawing.Size(674, 313)
         Me.panDummyTop.TabIndex = 0
         '
         'userRegisterkarten
         '
-        Me.userRegisterkarten.Size = New System.Drawing.Size(674, 313)
+        Me.userRegisterkarten.Size = New System.Drawing.Size(674, 37)
         '
         'pOverview
         '
