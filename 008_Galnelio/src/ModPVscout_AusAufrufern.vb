@@ -487,9 +487,11 @@ Partial Public Module ModPVscout
 
 #Region "Projekt, Gestell, Anschlussplan (ModPVscout.56, 58, 59, 61, 69)"
 
-    ' Written from its callers: when the mounting-system window opens, the formats it cannot lay are
+    ' Written from its callers: when the mounting-system window opens, it takes the roof, module and
+    ' system of the project and lists the makers (setAktiv), and the formats it cannot lay are
     ' marked in the status (as when it closes).
     Private Sub initFrmGestellsystem(ByVal p_frm As Object)
+        CallSetAktiv(p_frm)
         SetFormatStatus(p_frm, Nothing)
     End Sub
 
@@ -648,6 +650,19 @@ Partial Public Module ModPVscout
 
     Public Function isErweiterteAnsicht() As Boolean
         Return m_ErweiterteAnsicht
+    End Function
+
+    ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.2.vb): the colour of a marked
+    ' value (red, as the storage list marks it); the manufacturer-neutral view, which hides the
+    ' battery's maker and name: a held switch, off (False) as no setting holds it.
+    Public Function getMarkierungsfarbe() As System.Drawing.Color
+        Return System.Drawing.Color.Red
+    End Function
+
+    Private m_Herstellerneutral As Boolean
+
+    Public Function isHerstellerneutral() As Boolean
+        Return m_Herstellerneutral
     End Function
 
     Public Function isFarbmarkierungAktiv() As Boolean
