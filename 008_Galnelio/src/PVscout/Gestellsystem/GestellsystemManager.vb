@@ -931,7 +931,7 @@ Namespace PVscout.Gestellsystem
                         systemTyp = Global.Renvotro.Typ.Gestellsystem.EINLAGIG
                     End If
                     gestellsystem.erzeugeIGestellsystem(
-                        Global.Renvotro.Typ.Gestellsystem.EINLAGIG,
+                        systemTyp,
                         datenDachzeichnung.PVModul,
                         a.Item2,
                         a.Item1,

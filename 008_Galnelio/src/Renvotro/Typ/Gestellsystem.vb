@@ -2,14 +2,14 @@ Namespace Renvotro.Typ
 Public Class Gestellsystem
   Inherits Galnelio.Typ.Gestellsystem
 
-  Public Shared EINLAGIG As New Renvotro.Typ.Gestellsystem("")
-  Public Shared ZWEILAGIG As New Renvotro.Typ.Gestellsystem("")
-  Public Shared EINLAGIG_CHRONOS As New Renvotro.Typ.Gestellsystem("")
-  Public Shared ZWEILAGIG_CHRONOS As New Renvotro.Typ.Gestellsystem("")
-  Public Shared EINLAGIG_TRAPEZ As New Renvotro.Typ.Gestellsystem("")
-  Public Shared EINLAGIG_TRAPEZ_CHRONOS As New Renvotro.Typ.Gestellsystem("")
-  Public Shared AUFSTAENDERUNG_SUED As New Renvotro.Typ.Gestellsystem("")
-  Public Shared AUFSTAENDERUNG_OSTWEST As New Renvotro.Typ.Gestellsystem("")
+  Public Shared EINLAGIG As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.EINLAGIG")
+  Public Shared ZWEILAGIG As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.ZWEILAGIG")
+  Public Shared EINLAGIG_CHRONOS As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.EINLAGIG_CHRONOS")
+  Public Shared ZWEILAGIG_CHRONOS As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.ZWEILAGIG_CHRONOS")
+  Public Shared EINLAGIG_TRAPEZ As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.EINLAGIG_TRAPEZ")
+  Public Shared EINLAGIG_TRAPEZ_CHRONOS As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.EINLAGIG_TRAPEZ_CHRONOS")
+  Public Shared AUFSTAENDERUNG_SUED As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.AUFSTAENDERUNG_SUED")
+  Public Shared AUFSTAENDERUNG_OSTWEST As New Renvotro.Typ.Gestellsystem("Renvotro.Gestellsystem.AUFSTAENDERUNG_OSTWEST")
 
   ''' <summary>
   ''' Standardkonstruktor ohne die Übergabe eines Parameters

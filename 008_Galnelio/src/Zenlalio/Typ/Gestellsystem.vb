@@ -3,13 +3,13 @@ Namespace Zenlalio.Typ
     Public Class Gestellsystem
         Inherits Galnelio.Typ.Gestellsystem
 
-        Public Shared ZENLALIO_EINLAGIG As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_ZWEILAGIG As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_EINLAGIG_TRAPEZ As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("")
-        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("")
+        Public Shared ZENLALIO_EINLAGIG As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_EINLAGIG")
+        Public Shared ZENLALIO_ZWEILAGIG As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_ZWEILAGIG")
+        Public Shared ZENLALIO_EINLAGIG_TRAPEZ As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_EINLAGIG_TRAPEZ")
+        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_TRICFDUO_AUFSTAENDERUNG")
+        Public Shared ZENLALIO_TRICFDUO_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_TRICFDUO_AUFSTAENDERUNG_OSTWEST")
+        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG")
+        Public Shared ZENLALIO_TRICFBOX_AUFSTAENDERUNG_OSTWEST As Gestellsystem = New Gestellsystem("Zenlalio.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG_OSTWEST")
 
         Sub New()
         End Sub
