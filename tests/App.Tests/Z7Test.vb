@@ -29,8 +29,11 @@ Public Class Z7Test
         System.IO.File.Copy(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/" & p_Datei), p_Ziel & p_Datei)
     End Sub
 
-    <Fact>
-    Public Sub Kabelverluste_der_Strecke_Wechselrichter_PV_ohne_Standortdaten()
+    ''' <summary>
+    ''' Plant wie der Anwender bis zur Seite Verkabelung (mit p_Standort an einem Standort, dessen
+    ''' Klimadatei im Standortordner liegt) und prüft dann mit p_Pruefe.
+    ''' </summary>
+    Private Shared Sub planeBisVerkabelung(ByVal p_Standort As Boolean, ByVal p_Pruefe As Action(Of FrmMain))
         Dim ordner As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Z7Test_" & Guid.NewGuid().ToString("N"))
         Dim vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Dim feld As FieldInfo = GetType(ModPVscout).GetField("m_neueKombis", c_Flags)
@@ -39,6 +42,8 @@ Public Class Z7Test
         Dim dachFeld As FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", c_Flags)
         Dim dachVorher As Object = dachFeld.GetValue(Nothing)
         Dim kabelDb As FieldInfo = GetType(ModPVscout).GetField("Database_KabelStrecken", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
+        Dim pfadFeld As FieldInfo = GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", c_Flags)
+        Dim pfadVorher As Object = pfadFeld.GetValue(Nothing)
         Using l_Start As New W18Start()
             Try
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
@@ -63,6 +68,24 @@ Public Class Z7Test
                 modul.Breite_mm = 1134D
 
                 ModPVscout.g_projekt = New Projekt()
+                If p_Standort Then
+                    ' Klimadatei Typ 0002 im Klartext: Kennung, 12 Kopfzeilen, je Einstrahlungsklasse eine
+                    ' Zeile mit den Häufigkeiten je Azimut- und Neigungsspalte (0 bis 164) und der
+                    ' mittleren Modultemperatur in Spalte 165; eine Leerzeile beendet die Klassen.
+                    Dim standorte As String = System.IO.Path.Combine(ordner, "Standorte") & System.IO.Path.DirectorySeparatorChar
+                    System.IO.Directory.CreateDirectory(standorte)
+                    Dim zeilen As New List(Of String) From {"0002"}
+                    For i As Integer = 1 To 12
+                        zeilen.Add("Kopf " & i)
+                    Next
+                    For Each haeufigkeit As Integer In New Integer() {500, 300, 200}
+                        zeilen.Add(String.Join(";", Enumerable.Repeat(haeufigkeit.ToString(), 165)) & ";25")
+                    Next
+                    zeilen.Add("")
+                    System.IO.File.WriteAllLines(standorte & "Z7Ort.mdb1", zeilen)
+                    pfadFeld.SetValue(Nothing, standorte)
+                    ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort(standorte, "Z7Ort")
+                End If
                 Dim dach As New Global.PVscout.Dachzeichnung.DatenDachzeichnung()
                 dach.ID = 0
                 dach.PVModul = modul
@@ -106,6 +129,25 @@ Public Class Z7Test
                     Dim gezeigt As Kombination.DataList = CType(GetType(GUI.Auslegung.UserAuslegung).GetField("m_KombinationsList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), Kombination.DataList)
                     hauptfenster.userVorschlagWRAuslegungAlternative1_WRFilterAufGuiSchreiben(alternativen, gezeigt(1))
                     hauptfenster.ShowUserCtrl("userVerkabelung1", False)
+                    p_Pruefe(hauptfenster)
+                End Using
+            Finally
+                feld.SetValue(Nothing, Nothing)
+                arbeiter.SetValue(Nothing, arbeiterVorher)
+                kabelDb.SetValue(Nothing, Nothing)
+                dachFeld.SetValue(Nothing, dachVorher)
+                pfadFeld.SetValue(Nothing, pfadVorher)
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorher)
+                ModPVscout.reloadWRDatenbank()
+                If System.IO.Directory.Exists(ordner) Then System.IO.Directory.Delete(ordner, True)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Kabelverluste_der_Strecke_Wechselrichter_PV_ohne_Standortdaten()
+        planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
                     Dim zeile As GUI.Auslegung.UserVerkabelungitem = finde(Of GUI.Auslegung.UserVerkabelungitem)(hauptfenster)
                     Assert.NotNull(zeile)
 
@@ -142,17 +184,27 @@ Public Class Z7Test
                     ' mal 100 und färbt über 1 % rot): derselbe Wert ohne den Faktor 100, 10 m 4 mm² also 0,31 %.
                     Assert.Equal(0.00030962, spannungsabfall(0)(vier), 8)
                     Assert.Equal(0.00020641, spannungsabfall(0)(sechs), 8)
-                End Using
-            Finally
-                feld.SetValue(Nothing, Nothing)
-                arbeiter.SetValue(Nothing, arbeiterVorher)
-                kabelDb.SetValue(Nothing, Nothing)
-                dachFeld.SetValue(Nothing, dachVorher)
-                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorher)
-                ModPVscout.reloadWRDatenbank()
-                If System.IO.Directory.Exists(ordner) Then System.IO.Directory.Delete(ordner, True)
-            End Try
-        End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Mit Standort: die Häufigkeiten der Einstrahlung, die getEinstrahlungsHaeufigkeitenarray je Dach
+    ''' liefert, findet die Ertragsrechnung unter Neigung|Ausrichtung ("30|180", wie die Temperaturen).
+    ''' </summary>
+    <Fact>
+    Public Sub Ertrag_findet_die_Einstrahlung_des_Standorts()
+        planeBisVerkabelung(True,
+            Sub(hauptfenster As FrmMain)
+                Dim einstrahlung As Dictionary(Of String, List(Of Integer)) = ModPVscout.getEinstrahlungsHaeufigkeitenarray()
+                Dim temperaturen As Dictionary(Of String, List(Of Double)) = ModPVscout.getTemperatrurarray()
+                Assert.Equal(New String() {"30|180"}, einstrahlung.Keys.ToArray())
+                Assert.Equal(New String() {"30|180"}, temperaturen.Keys.ToArray())
+                Assert.Equal(New Integer() {500, 300, 200, 0}, einstrahlung("30|180").Take(4).ToArray())
+                ' Der Schlüssel, unter dem die Ertragsrechnung (ErtragsberechnungHaufigkeiten) je MPP-Tracker
+                ' der gewählten Verschaltung nachschlägt.
+                Dim ver As Verschaltung = ModPVscout.g_projekt.Kombination(0).getVerschaltungen(False)(0)
+                Assert.True(einstrahlung.ContainsKey(CStr(ver.getNeigungAnMPPT(0)) & "|" & CStr(ver.getAusrichtungAnMPPT(0))))
+            End Sub)
     End Sub
 
 End Class
