@@ -14,7 +14,7 @@ Public Class X17Test
 
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
-    Private Shared Function finde(Of T As System.Windows.Forms.Control)(ByVal p_Control As System.Windows.Forms.Control) As T
+    Friend Shared Function finde(Of T As System.Windows.Forms.Control)(ByVal p_Control As System.Windows.Forms.Control) As T
         For Each c As System.Windows.Forms.Control In p_Control.Controls
             If TypeOf c Is T Then Return CType(c, T)
             Dim gefunden As T = finde(Of T)(c)

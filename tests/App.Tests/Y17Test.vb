@@ -14,16 +14,7 @@ Public Class Y17Test
 
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
-    Private Shared Function finde(Of T As System.Windows.Forms.Control)(ByVal p_Control As System.Windows.Forms.Control) As T
-        For Each c As System.Windows.Forms.Control In p_Control.Controls
-            If TypeOf c Is T Then Return CType(c, T)
-            Dim gefunden As T = finde(Of T)(c)
-            If gefunden IsNot Nothing Then Return gefunden
-        Next
-        Return Nothing
-    End Function
-
-    Private Shared Sub kopiere(ByVal p_Datei As String, ByVal p_Ziel As String)
+    Friend Shared Sub kopiere(ByVal p_Datei As String, ByVal p_Ziel As String)
         Dim quelle As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until System.IO.File.Exists(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/" & p_Datei))
             quelle = quelle.Parent
@@ -88,7 +79,7 @@ Public Class Y17Test
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
                     hauptfenster.ShowUserCtrl("AuslegungAlternativenWR", False)
-                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
+                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = X17Test.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("setWechselrichterListe", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(seite, New Object() {ModPVscout.getWechselrichterDatabase().ToArray()})
                     Dim knopf As Object = GetType(GUI.Auslegung.UserFilterWechselrichter).GetProperty("buAuslegungStarten", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(seite)
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("buAuslegungStarten_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite, New Object() {knopf, EventArgs.Empty})
@@ -110,7 +101,7 @@ Public Class Y17Test
                     ' Planen > Alternativen: "Übernehmen" gibt nach seiner Rückfrage die gezeigte
                     ' Alternative an das Hauptfenster; gezeigt wird die zweite.
                     hauptfenster.ShowUserCtrl("AuslegungAlternativen", False)
-                    Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
+                    Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = X17Test.finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
                     Dim gezeigt As Kombination.DataList = CType(GetType(GUI.Auslegung.UserAuslegung).GetField("m_KombinationsList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), Kombination.DataList)
                     Assert.NotSame(ModPVscout.g_projekt.Kombination(0), gezeigt(1))
                     Dim kombi As Kombination.Data = gezeigt(1)

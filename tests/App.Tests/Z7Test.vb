@@ -12,23 +12,6 @@ Public Class Z7Test
 
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
-    Private Shared Function finde(Of T As System.Windows.Forms.Control)(ByVal p_Control As System.Windows.Forms.Control) As T
-        For Each c As System.Windows.Forms.Control In p_Control.Controls
-            If TypeOf c Is T Then Return CType(c, T)
-            Dim gefunden As T = finde(Of T)(c)
-            If gefunden IsNot Nothing Then Return gefunden
-        Next
-        Return Nothing
-    End Function
-
-    Private Shared Sub kopiere(ByVal p_Datei As String, ByVal p_Ziel As String)
-        Dim quelle As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until System.IO.File.Exists(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/" & p_Datei))
-            quelle = quelle.Parent
-        Loop
-        System.IO.File.Copy(System.IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/" & p_Datei), p_Ziel & p_Datei)
-    End Sub
-
     ''' <summary>
     ''' Plant wie der Anwender bis zur Seite Verkabelung (mit p_Standort an einem Standort, dessen
     ''' Klimadatei im Standortordner liegt) und prüft dann mit p_Pruefe.
@@ -49,8 +32,8 @@ Public Class Z7Test
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
                 Dim datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
                 System.IO.Directory.CreateDirectory(datenbank)
-                kopiere("Datenbank_Wechselrichter.dat", datenbank)
-                kopiere("Datenbank_KabelStrecke.dat", datenbank)
+                Y17Test.kopiere("Datenbank_Wechselrichter.dat", datenbank)
+                Y17Test.kopiere("Datenbank_KabelStrecke.dat", datenbank)
                 ModPVscout.reloadWRDatenbank()
                 kabelDb.SetValue(Nothing, Nothing)
 
@@ -108,7 +91,7 @@ Public Class Z7Test
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
                     hauptfenster.ShowUserCtrl("AuslegungAlternativenWR", False)
-                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
+                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = X17Test.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("setWechselrichterListe", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(seite, New Object() {ModPVscout.getWechselrichterDatabase().ToArray()})
                     Dim knopf As Object = GetType(GUI.Auslegung.UserFilterWechselrichter).GetProperty("buAuslegungStarten", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(seite)
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("buAuslegungStarten_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite, New Object() {knopf, EventArgs.Empty})
@@ -125,7 +108,7 @@ Public Class Z7Test
                     hauptfenster.ShowUserCtrl("userVorschlagWRAuslegung1", False)
                     ' Planen > Alternativen: die zweite Alternative übernehmen; die Seite Verkabelung zeigt sie.
                     hauptfenster.ShowUserCtrl("AuslegungAlternativen", False)
-                    Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
+                    Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = X17Test.finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
                     Dim gezeigt As Kombination.DataList = CType(GetType(GUI.Auslegung.UserAuslegung).GetField("m_KombinationsList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), Kombination.DataList)
                     hauptfenster.userVorschlagWRAuslegungAlternative1_WRFilterAufGuiSchreiben(alternativen, gezeigt(1))
                     hauptfenster.ShowUserCtrl("userVerkabelung1", False)
@@ -148,7 +131,7 @@ Public Class Z7Test
     Public Sub Kabelverluste_der_Strecke_Wechselrichter_PV_ohne_Standortdaten()
         planeBisVerkabelung(False,
             Sub(hauptfenster As FrmMain)
-                    Dim zeile As GUI.Auslegung.UserVerkabelungitem = finde(Of GUI.Auslegung.UserVerkabelungitem)(hauptfenster)
+                    Dim zeile As GUI.Auslegung.UserVerkabelungitem = X17Test.finde(Of GUI.Auslegung.UserVerkabelungitem)(hauptfenster)
                     Assert.NotNull(zeile)
 
                     ' Ohne Standort hat das Projekt keine Klimadaten (getTemperatrurarray gibt Nothing).
