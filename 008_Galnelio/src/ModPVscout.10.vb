@@ -228,6 +228,7 @@ Partial Public Module ModPVscout
         g_projekt = Nothing
         g_neuesProjektNeuLaden()
         g_projekt = New Projekt()
+        setDefaultStandort()
         g_dlgMain.setAnsichtAktiv(True)
     End Sub
     '

@@ -120,11 +120,12 @@ Partial Public Module ModPVscout
             End If
         Next
 
-        ' Without a match the first subdirectory is used; without any (no location data) there is
-        ' no default location.
+        ' Without a match the first subdirectory is used; without any (no location data) the
+        ' project gets the settings' default location, as the location step gives it, with the supplier
+        ' the location choice prefers (saving writes the supplier).
         If defaultWert Is Nothing AndAlso dbArray.Length > 0 Then defaultWert = dbArray(0)
 
-        If defaultWert Is Nothing Then Return Nothing
+        If defaultWert Is Nothing Then Return New Galnelio.Standort.Standort(getStandortDatenpfad(), g_SettingsApplication.DefaultStandortID) With {.Lieferant = Galnelio.Standort.Typ.Lieferant.LIEFERANT_SELVOLOR}
 
         Return New Galnelio.Standort.Standort(Path.GetFileNameWithoutExtension(defaultWert), g_SettingsApplication.getStandortDefaultDescription(), g_SettingsApplication.getStandort(defaultWert), Constant.ToleranzZielstandort, Constant.ToleranzZielstandort)
 
