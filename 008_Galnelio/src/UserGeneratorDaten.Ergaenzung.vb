@@ -38,6 +38,8 @@ Partial Public Class UserGeneratorDaten
         For Each knopf As Galnelio.Controls.RadioButton.RadioButtonLanguage In knoepfe.Values
             knopf.Checked = p_Bildknopf IsNot Nothing AndAlso knoepfe.ContainsKey(p_Bildknopf) AndAlso knoepfe(p_Bildknopf) Is knopf
         Next
+        ' the covering list (cb_Dacheindeckung, read by the roof reader) of the chosen roof: flat-roof or pitched-roof coverings
+        initDacheindeckung(If(p_Bildknopf Is rbpFlachdach, Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dachart.SATTELDACH))
     End Sub
 
     ''' <summary>

@@ -191,7 +191,8 @@
         Me.cbSchneelastzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbSchneelastzone", .Visible = False}
         Me.cbWindzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbWindzone", .Visible = False}
         Me.cb_DachausrichtungKleinMP1 = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_DachausrichtungKleinMP1", .Visible = False}
-        Me.cb_Dacheindeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Dacheindeckung", .Visible = False}
+        ' the covering list initDacheindeckung fills (ComboDachdeckung), under the name the roof reader and writer call it
+        Me.cb_Dacheindeckung = Me.ComboDachdeckung
         Me.cb_auswahl_Blech = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Blech", .Visible = False}
         Me.cb_auswahl_Stahl = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_auswahl_Stahl", .Visible = False}
         Me.cbo_Dachkonstruktion = Me.ComboDachkonstruktion
