@@ -177,7 +177,7 @@ Partial Public Class FrmAuswahlModul
 
         ' Runs whether or not a valid module was chosen; TryCast then passes Nothing.
         Try
-            DirectCast(Me.Parent, FrmMain).UpdateSelectedModule(Me, TryCast(comboModul.SelectedItem, PVModul))
+            DirectCast(Me.getMainWindow(), FrmMain).UpdateSelectedModule(Me, TryCast(comboModul.SelectedItem, PVModul))
         Catch ex As Exception
             ModMsgBox.MsgBox(ex.Source & " " & ex.Message)
         End Try

@@ -121,6 +121,7 @@ Partial Public Class FrmAuswahlModul
         InitializeComponent()
         InitializeSteuerelemente()
         m_alsEigenschaftenAnzeigen = p_alsEigenschaftenAnzeigen
+        AddHandler Me.Ok, AddressOf OKButton_Click
     End Sub
 
     Private Sub InitializeSteuerelemente()

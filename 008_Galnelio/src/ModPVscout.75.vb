@@ -644,6 +644,7 @@ Module ModPVscout
         AddSchreibeStandortAufGui(p_frmMain, New FrmMain.SchreibeStandortAufGuiEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
         AddLieferantChanged(p_frmMain, New FrmMain.LieferantChangedEventHandler(AddressOf g_dlgMain_UserStandort_LieferantChanged))
         Add_LeseKundenDatenVonGui(p_frmMain, New FrmMain.LeseKundenDatenVonGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_holeWerteVonGui))
+        Add_LesePVModulDatenVonGui(p_frmMain, New FrmMain.LesePVModulDatenVonGuiEventHandler(AddressOf g_dlgMain_UserAuswahlModultyp_holeWerteVonGui))
         Add_SchreibeKundenDatenAufGui(p_frmMain, New FrmMain.SchreibeKundenDatenAufGuiEventHandler(AddressOf g_dlgMain_UserKundenDaten_SchreibeWerteAufGui))
         Add_KundenDatenZuProjektDaten(p_frmMain, New FrmMain.KundenDatenZuProjektDatenEventHandler(AddressOf g_dlgMain_UserKundenDaten_KundenDatenZuProjektDaten))
         Add_LeseProjektDatenVonGui(p_frmMain, New FrmMain.LeseProjektDatenVonGuiEventHandler(AddressOf g_dlgMain_UserProjekt_holeWerteVonGui))

@@ -54,7 +54,7 @@ Partial Public Class Projekt : Implements IXmlSerializable
     ''' The three combination lists share one type but are kept apart: one with storage, one
     ''' without, plus a single held list.
     ''' </summary>
-    Private m_kombination As Galnelio.Auslegung.Kombination.DataList
+    Private m_kombination As New Galnelio.Auslegung.Kombination.DataList
     Private m_kombinationListe As Galnelio.Auslegung.Kombination.DataList
     Private m_kombinationListeMitAkku As Galnelio.Auslegung.Kombination.DataList
     Private m_Leistungsfaktor_CosPhi_checked As Boolean
