@@ -32,6 +32,10 @@ Partial Public Class FrmVerkabelung
 
         'The Designer 
         InitializeComponent()
+        ' Die Felder der Maske sind die Steuerelemente des Designers (gleiche Lage: Liste, Standardzeile, Verluste).
+        lvKabelstrecken = lvStrings : panStandardVerkabelung = pnlSettings : lbSpannungsabfall = lblInfo : lbEnergieverluste = lblHint
+        tbKabellaengeStandard = tbmInverterCount : comboKabelLaengeStandard = cbInverters : comboQuerschnittStandard = cbMaxCombinerboxes
+        buKabelLaengeUebernehmen = buInverters : buKabelQuerschnittUebernehmen = buMaxCombinerboxes
         ' The metre-ware mode is decided by the first route list alone, so at least one list must
         ' exist. This flag must be set before initVerkabelungStandard runs.
         m_isMeterware = p_momentaneKabelstreckeliste.getStrecken()(0).StreckenTyp = Galnelio.Typ.Strecke.METERWARE

@@ -12,6 +12,12 @@ Partial Public Class UserVerkabelungitem
         m_kabelStrecke3Item = New Galnelio.Controls.Menue.MenuItem
         m_kabelStrecke4Item = New Galnelio.Controls.Menue.MenuItem
         m_kabelStrecke5Item = New Galnelio.Controls.Menue.MenuItem
+        ' Die Menüpunkte stehen im Kontextmenü der Zeile (das die Stufenbilder tragen), statt der
+        ' Menüpunkte der vorigen Darstellung.
+        If m_verkabelungGroup Is Nothing Then m_verkabelungGroup = New Galnelio.Controls.Menue.MenuItem With {.Text = "Ver&kabelung"} : m_menuItems.MenuItems.Add(0, m_verkabelungGroup)
+        m_verkabelungGroup.MenuItems.Clear()
+        m_verkabelungGroup.MenuItems.AddRange({m_kabelStrecke1Item, m_kabelStrecke2Item, m_kabelStrecke3Item, m_kabelStrecke4Item, m_kabelStrecke5Item})
+        For i As Integer = 0 To 4 : m_verkabelungGroup.MenuItems(i).Text = "Kabelstrecke " & CStr(i + 1) : Next
         hideAllVerkabelungMenuItems()
     End Sub
 
