@@ -116,9 +116,12 @@ Public Class ProjektdateiTest
         Dim l_Navigation As System.Reflection.FieldInfo = GetType(ModPVscout).GetField("navigationsItemListe", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
         Dim l_AltNavigation As Object = l_Navigation.GetValue(Nothing)
         Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Dim l_AltEinstellungen As Galnelio.Settings = ModPVscout.g_SettingsApplication
         Try
             ' der Projektverlauf liegt bei den Anwenderdaten: ein eigener Ordner für den Test
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.GetDirectoryName(l_Datei))
+            ' die Einstellungen, die der Start vor dem Hauptfenster liest (Vorgabestandort)
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings()
             ' das Hauptfenster, wie der Startbildschirm es anlegt
             l_Navigation.SetValue(Nothing, Nothing)
             Assert.True(ModPVscout.HauptfensterAnlegen())
@@ -152,6 +155,7 @@ Public Class ProjektdateiTest
             ModPVscout.g_dlgMain = l_AltFenster
             ModPVscout.g_projekt = l_AltProjekt
             ModPVscout.c_FirmenEinstellungen = l_AltFirma
+            ModPVscout.g_SettingsApplication = l_AltEinstellungen
             l_Navigation.SetValue(Nothing, l_AltNavigation)
         End Try
     End Sub
