@@ -190,7 +190,6 @@ Partial Public Module ModPVscout
         Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
     End Function
 
-    ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>
     ''' <summary>Die Freifläche (und die Dachfläche auf einem Dach) gehört zur Vollversion, wie die Verschattung (ModPVscout.58).</summary>
     Friend Function IstFreiflaecheLizenziert() As Boolean
         Return Galnelio.Lizenz.LizenzInfo.istVollversion()
@@ -207,8 +206,9 @@ Partial Public Module ModPVscout
     ''' Modulausrichtungswinkel ändern): ihre Modulfelder und Module fallen weg, wie beim Wechsel des Gestellsystems.
     ''' </summary>
     Private Sub ZuruecksetzenModulbelegung()
-        LoescheModulfelder(ZeichenflaecheDerDachzeichnung())
-        LoescheBelegung(ZeichenflaecheDerDachzeichnung())
+        Dim zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente = ZeichenflaecheDerDachzeichnung()
+        LoescheModulfelder(zeichenflaeche)
+        LoescheBelegung(zeichenflaeche)
     End Sub
 
     ''' <summary>Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen).</summary>
@@ -216,6 +216,7 @@ Partial Public Module ModPVscout
         AktualisiereAnsicht(ZeichenflaecheDerDachzeichnung())
     End Sub
 
+    ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>
     Friend Function freischalterExist(ByVal p_Stufe As Galnelio.Auslegung.Stufe.Freischalter) As Boolean
         Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
     End Function
