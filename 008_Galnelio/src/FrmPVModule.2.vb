@@ -35,8 +35,8 @@ Partial Public Class FrmPVModule
         End If
 
         laender = New List(Of Galnelio.Artikel.Laenderfreigabe.Land)
-        For Each eintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getLaender()
-            For Each unterEintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getStandorte(CInt(eintrag.ID))
+        For Each eintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getKontinente()
+            For Each unterEintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getLaender(CInt(eintrag.ID))
                 ' The key is the country ID followed directly by the site ID. Country 4 with site
                 ' 12 gives "412".
                 laender.Add(New Galnelio.Artikel.Laenderfreigabe.Land(eintrag.ID & "" & unterEintrag.ID, unterEintrag.Name))
@@ -84,7 +84,7 @@ Partial Public Class FrmPVModule
                         checkNameExists(neuesModul)
                         artikelText = neuesModul.ArtikelText
                         artikelText.Bezeichnung = artikelText.Bezeichnung & CStr(m_counter)
-                        View(neuesModul)
+                        ZeigePVModul(neuesModul)
                         userRegisterkarten.selectRegisterkarte("")
                         m_aktuelzuEditierendesPvModul = Nothing
                         Return

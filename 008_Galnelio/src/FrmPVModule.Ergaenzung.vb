@@ -143,14 +143,14 @@ Partial Public Class FrmPVModule
     End Sub
 
     ''' <summary>
-    ''' Die mitgelieferten PV-Module in die Kopierliste (Nr., Bezeichnung, Hersteller), wie die Kopie sie liest.
+    ''' Die mitgelieferten PV-Module in die Kopierliste (Nr., Benutzer, Hersteller), wie buEditNichtEigeneModul_Click sie liest.
     ''' </summary>
     Private Sub fillListViewCopy(ByVal p_PVModuleListe As List(Of Galnelio.Artikel.PVModul))
         Me.lvListeCopy.Items.Clear()
         If p_PVModuleListe Is Nothing Then Exit Sub
         For Each pvModul As Galnelio.Artikel.PVModul In p_PVModuleListe
             Dim lvItem As New ListViewItem(CStr(Me.lvListeCopy.Items.Count + 1))
-            lvItem.SubItems.Add(pvModul.GetModulBezeichnung())
+            lvItem.SubItems.Add(pvModul.BenutzerName)
             lvItem.SubItems.Add(pvModul.Hersteller)
             Me.lvListeCopy.Items.Add(lvItem)
         Next
@@ -158,7 +158,7 @@ Partial Public Class FrmPVModule
 
     ''' <summary>
     ''' Die eigenen PV-Module in die Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), die Import-/Exportliste
-    ''' und die Modultabelle (Nr., Hersteller, Typ), wie Löschen, Export und buEdit_Click sie lesen.
+    ''' (Nr., Benutzer, Hersteller) und die Modultabelle (Nr., Hersteller, Typ), wie Löschen, Export und buEdit_Click sie lesen.
     ''' </summary>
     Private Sub fillListViewBenutzer()
         Me.lvListeOverview.Items.Clear()
@@ -171,10 +171,47 @@ Partial Public Class FrmPVModule
             lvItem.SubItems.Add(pvModul.Hersteller)
             lvItem.Tag = pvModul
             Me.lvListeOverview.Items.Add(lvItem)
-            Me.lvListeImportExport.Items.Add(CType(lvItem.Clone(), ListViewItem))
+            Me.lvListeImportExport.Items.Add(New ListViewItem(New String() {lvItem.Text, pvModul.BenutzerName, pvModul.Hersteller}))
             Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.Typ)
         Next
     End Sub
+
+    ''' <summary>Der angemeldete Benutzer des Rechners (wie FrmPVSpeicher.getAktuellerBenutzer): ihm gehören die eigenen Module.</summary>
+    Private Function getBenutzerName() As String
+        Return System.Environment.UserName
+    End Function
+
+    ''' <summary>Ein Modul eines anderen Benutzers (buImport_Click): sein BenutzerName ist nicht der angemeldete.</summary>
+    Private Function istFremdesModul(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean
+        Return Not String.Equals(p_PVModul.BenutzerName, getBenutzerName())
+    End Function
+
+    ''' <summary>Ein eigenes Modul des Dialogs p_Dialog trägt schon den Namen von p_PVModul (buImport_Click benennt es dann um).</summary>
+    Private Shared Function objectExists(ByVal p_Dialog As FrmPVModule, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean
+        For Each vorhanden As Galnelio.Artikel.PVModul In p_Dialog.m_PVModuleListBenutzer
+            If vorhanden IsNot p_PVModul AndAlso String.Equals(vorhanden.Name, p_PVModul.Name) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Die Maske bearbeitet ein vorhandenes eigenes Modul (True) oder nicht (False: buEditNichtEigeneModul_Click zeigt
+    ''' die Kopie eines mitgelieferten als neues); gehalten wie FrmWechselrichter.setzeBearbeitungsmodus.
+    ''' </summary>
+    Private m_EditModus As Boolean
+
+    Private Sub setEditModus(ByVal p_EditModus As Boolean)
+        m_EditModus = p_EditModus
+    End Sub
+
+    ''' <summary>
+    ''' Nach dem Import (buImport_Click) zeigen die Listen des Moduldialogs die Zeilen der gewachsenen Liste der eigenen Module.
+    ''' </summary>
+    Private NotInheritable Class CAD
+        Public Shared Sub setListenHeightModule(ByVal p_Dialog As FrmPVModule)
+            p_Dialog.fillListViews()
+        End Sub
+    End Class
 
     ''' <summary>Die ID des Moduls ist schon vergeben: ein anderes eigenes oder mitgeliefertes Modul trägt sie (buCopy_Click: die Kopie bekommt dann eine neue).</summary>
     Private Function existiertPVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean

@@ -260,6 +260,13 @@
         Me.ComboBoxZellenmaterial.SelectedIndex = 0
         Me.ComboBoxZellen.Items.AddRange([Enum].GetValues(GetType(Galnelio.Typ.Zellen)).Cast(Of Object)().ToArray())
         Me.ComboBoxZellen.SelectedIndex = 0
+        ' Die Knöpfe und Listen von Import/Export, Kopie und Länderfreigabe rufen ihre Handler (FrmPVModule.2).
+        AddHandler Me.buLaenderfreigabe.Click, AddressOf Me.buLaenderfreigabe_Click
+        AddHandler Me.buEditNichtEigeneModul.Click, AddressOf Me.buEditNichtEigeneModul_Click
+        AddHandler Me.buExport.Click, AddressOf Me.buExport_Click
+        AddHandler Me.buImport.Click, AddressOf Me.buImport_Click
+        AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
+        AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
     End Sub
 
 End Class

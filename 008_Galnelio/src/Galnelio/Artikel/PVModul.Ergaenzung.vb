@@ -5,5 +5,11 @@ Namespace Galnelio.Artikel
         ''' wenn existiertPVModul sie schon vergeben findet); Guid.Empty, bis eine vergeben wird.
         ''' </summary>
         Public Property ID As Guid
+
+        ''' <summary>
+        ''' Der Benutzer, dem das Modul gehört (wie PvSpeicher.Benutzer): ein importiertes Modul eines anderen Benutzers
+        ''' bekommt den angemeldeten (FrmPVModule.2 buImport_Click); Kopier- und Exportliste zeigen ihn in Spalte 1.
+        ''' </summary>
+        Public Property BenutzerName As String = String.Empty
     End Class
 End Namespace
