@@ -37,8 +37,8 @@ Partial Public Class FrmPVModule
         laender = New List(Of Galnelio.Artikel.Laenderfreigabe.Land)
         For Each eintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getKontinente()
             For Each unterEintrag As ComboBoxItemListe In ModPVscout.g_StandortListe.getLaender(CInt(eintrag.ID))
-                ' The key is the country ID followed directly by the site ID. Country 4 with site
-                ' 12 gives "412".
+                ' The key is the continent ID followed directly by the country ID. Continent 4 with
+                ' country 12 gives "412".
                 laender.Add(New Galnelio.Artikel.Laenderfreigabe.Land(eintrag.ID & "" & unterEintrag.ID, unterEintrag.Name))
             Next
         Next
