@@ -132,9 +132,9 @@ Partial Public Class FrmAuswahlModul
         ' If the parent is not FrmMain, or the call fails, the settings are reset through
         ' FrmProgrammSetting instead.
         Try
-            DirectCast(Me.Parent, FrmMain).EinstellungenSpeichern(userFilterPVModul, p_obj, p_liste)
+            DirectCast(Me.getMainWindow(), FrmMain).EinstellungenSpeichern(userFilterPVModul, p_obj, p_liste)
         Catch ex As Exception
-            DirectCast(Me.Parent, FrmProgrammSetting).EinstellungenZuruecksetzen(userFilterPVModul, p_obj)
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).EinstellungenZuruecksetzen(userFilterPVModul, p_obj)
         End Try
     End Sub
 
@@ -145,9 +145,9 @@ Partial Public Class FrmAuswahlModul
         End If
 
         Try
-            DirectCast(Me.Parent, FrmMain).SelectionChanged(Me, TryCast(comboModul.SelectedItem, PVModul))
+            DirectCast(Me.getMainWindow(), FrmMain).SelectionChanged(Me, TryCast(comboModul.SelectedItem, PVModul))
         Catch ex As Exception
-            DirectCast(Me.Parent, FrmProgrammSetting).SelectionChanged(Me, TryCast(comboModul.SelectedItem, PVModul))
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).SelectionChanged(Me, TryCast(comboModul.SelectedItem, PVModul))
         End Try
         ' Runs only after the parent has been told about the new selection.
         schreibeModuldetails()
@@ -155,9 +155,9 @@ Partial Public Class FrmAuswahlModul
 
     Private Sub userFilterPVModul_HoleWerteVonProjekt(sender As Object, aktuellerFilter As PVGenerator.FilterPVModule, p_func As GUI.PVGenerator.UserFilterPVModule.schreibeWerte)
         Try
-            DirectCast(Me.Parent, FrmMain).HoleWerteVonProjekt(userFilterPVModul, aktuellerFilter, p_func)
+            DirectCast(Me.getMainWindow(), FrmMain).HoleWerteVonProjekt(userFilterPVModul, aktuellerFilter, p_func)
         Catch ex As Exception
-            DirectCast(Me.Parent, FrmProgrammSetting).HoleWerteVonProjekt(userFilterPVModul, p_func)
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).HoleWerteVonProjekt(userFilterPVModul, p_func)
         End Try
     End Sub
 
@@ -194,7 +194,7 @@ Partial Public Class FrmAuswahlModul
             End If
 
             If PVModulList Is Nothing Then
-                DirectCast(Me.Parent, FrmMain).UpdateSelectedModule(Me, Nothing, AddressOf schreibeWerteHerstellerAufGui)
+                DirectCast(Me.getMainWindow(), FrmMain).UpdateSelectedModule(Me, Nothing, AddressOf schreibeWerteHerstellerAufGui)
             End If
 
             ' Clearing the items also resets SelectedIndex to -1, so the selection block below
@@ -241,14 +241,14 @@ Partial Public Class FrmAuswahlModul
     Private Sub UserFilterPVModule1_FilterPVModuleVorsotieren(sender As Object, p_FilterPVModule As PVGenerator.FilterPVModule)
         Try
 
-            DirectCast(Me.Parent, FrmMain).UpdateSelectedModule(userFilterPVModul, p_FilterPVModule, AddressOf schreibeWerteHerstellerAufGui)
+            DirectCast(Me.getMainWindow(), FrmMain).UpdateSelectedModule(userFilterPVModul, p_FilterPVModule, AddressOf schreibeWerteHerstellerAufGui)
 
-            DirectCast(Me.Parent, FrmMain).LoadModule(userFilterPVModul, AddressOf selektiereWerteHerstellerAufGui)
+            DirectCast(Me.getMainWindow(), FrmMain).LoadModule(userFilterPVModul, AddressOf selektiereWerteHerstellerAufGui)
 
         Catch ex As Exception
-            DirectCast(Me.Parent, FrmProgrammSetting).UpdateSelectedModule(userFilterPVModul, p_FilterPVModule, AddressOf schreibeWerteHerstellerAufGui)
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).UpdateSelectedModule(userFilterPVModul, p_FilterPVModule, AddressOf schreibeWerteHerstellerAufGui)
 
-            DirectCast(Me.Parent, FrmProgrammSetting).LoadModule(userFilterPVModul, AddressOf selektiereWerteHerstellerAufGui)
+            DirectCast(Me.getMainWindow(), FrmProgrammSetting).LoadModule(userFilterPVModul, AddressOf selektiereWerteHerstellerAufGui)
         End Try
     End Sub
 
@@ -258,7 +258,7 @@ Partial Public Class FrmAuswahlModul
     ''' </summary>
     Private Sub UserFilterPVModule1_SindBenutzerPVModuleVorhanden(sender As Object, e As EventArgs, ByRef p_tester As Boolean)
         Try
-            DirectCast(Me.Parent, FrmMain).SindBenutzerPVModuleVorhanden(sender, e, p_tester)
+            DirectCast(Me.getMainWindow(), FrmMain).SindBenutzerPVModuleVorhanden(sender, e, p_tester)
 
         Catch ex As Exception
         End Try

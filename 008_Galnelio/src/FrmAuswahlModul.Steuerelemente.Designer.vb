@@ -122,6 +122,9 @@ Partial Public Class FrmAuswahlModul
         InitializeSteuerelemente()
         m_alsEigenschaftenAnzeigen = p_alsEigenschaftenAnzeigen
         AddHandler Me.Ok, AddressOf OKButton_Click
+        ' Die Wahl von Hersteller und Modell: selektiereWerteHerstellerAufGui nimmt diese Handler beim Füllen ab und hängt sie wieder an.
+        AddHandler Me.comboModulhersteller.SelectedIndexChanged, AddressOf Me.comboModulhersteller_SelectedIndexChanged
+        AddHandler Me.comboModultyp.SelectedIndexChanged, AddressOf Me.comboModultyp_SelectedIndexChanged
     End Sub
 
     Private Sub InitializeSteuerelemente()
