@@ -635,6 +635,77 @@ Partial Public Class FrmMain
 
 #End Region
 
+
+#Region "Strangverschaltung (FrmMain_Methods_GUI)"
+
+    ''' <summary>Die Werkzeugleiste der Strangverschaltung: das Menü, das UserMainFrame über der Seite anlegt.</summary>
+    Friend ReadOnly Property ToolbarStrangverschaltung As GUI.Auslegung.UserMenuStrangverschaltung
+        Get
+            If Me.navUserMainFrameUserContainer Is Nothing Then Return Nothing
+            Return Me.navUserMainFrameUserContainer.menuUserStrangverschaltung
+        End Get
+    End Property
+
+    ''' <summary>Eine Anlage (das Projekt) ist gewählt.</summary>
+    Private Function isSelectedAnlageAssigned() As Boolean
+        Return ModPVscout.g_projekt IsNot Nothing
+    End Function
+
+    ''' <summary>Auf einem Dach des Projekts sind Module zu Strängen verschaltet.</summary>
+    Private Function hasStrangverschaltung() As Boolean
+        If ModPVscout.g_projekt Is Nothing OrElse ModPVscout.g_projekt.Daecherliste Is Nothing Then Return False
+        For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In ModPVscout.g_projekt.Daecherliste
+            If dach IsNot Nothing AndAlso dach.getAnzahlModuleVerschaltet() > 0 Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Sperrt die Werkzeugleiste der Strangverschaltung, solange einer ihrer Befehle arbeitet
+    ''' (eventWaitingStatusChanged True), und gibt sie danach wieder frei.
+    ''' </summary>
+    Private Shared Sub disableEditsStrangverschaltung(ByVal p_Fenster As FrmMain)
+        If p_Fenster.ToolbarStrangverschaltung IsNot Nothing Then p_Fenster.ToolbarStrangverschaltung.Enabled = False
+    End Sub
+
+    Private Shared Sub enableEditsStrangverschaltung(ByVal p_Fenster As FrmMain)
+        If p_Fenster.ToolbarStrangverschaltung IsNot Nothing Then p_Fenster.ToolbarStrangverschaltung.Enabled = True
+    End Sub
+
+    ''' <summary>Die Arbeitsfläche des Fensters, auf der die Anlagenliste und der Verknüpfungseditor liegen.</summary>
+    Private m_desktopPanel As Arbeitsflaeche
+
+    Friend ReadOnly Property desktopPanel As Arbeitsflaeche
+        Get
+            If m_desktopPanel Is Nothing Then m_desktopPanel = New Arbeitsflaeche(Me)
+            Return m_desktopPanel
+        End Get
+    End Property
+
+    ''' <summary>Die Inhaltsfläche (ContentArea) mit der Anlagenliste (pnlAnlageList) und dem Verknüpfungseditor (madvConnector).</summary>
+    Friend NotInheritable Class Arbeitsflaeche
+        Private ReadOnly m_Fenster As FrmMain
+        Public Sub New(ByVal p_Fenster As FrmMain)
+            m_Fenster = p_Fenster
+        End Sub
+        Public ReadOnly Property Height As Integer
+            Get
+                Return m_Fenster.ContentArea.Height
+            End Get
+        End Property
+        Public ReadOnly Property isAnlageListVisible As Boolean
+            Get
+                Return m_Fenster.pnlAnlageList.Visible
+            End Get
+        End Property
+        Public ReadOnly Property isLinkEditorVisible As Boolean
+            Get
+                Return m_Fenster.madvConnector.Visible
+            End Get
+        End Property
+    End Class
+
+#End Region
 End Class
 
 Namespace Localize

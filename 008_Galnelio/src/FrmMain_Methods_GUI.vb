@@ -198,7 +198,7 @@ Partial Public Class FrmMain
 		' Every toolbar handler does nothing unless the active editor is a UserStrangverschaltung.
 		' After the TypeOf check the TryCast cannot give Nothing.
 		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
-			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Stringplanung)
+			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Strangverschaltung)
 		End If
 
 	End Sub
@@ -210,7 +210,7 @@ Partial Public Class FrmMain
 	Public Sub Kabelansicht(ByVal sender As Object, ByVal e As EventArgs)
 
 		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
-			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.Kabelzeichnung)
+			setDachModus(TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht.Zeichnung, enumDachModus.StrangverschaltungVekabelungsEbene)
 		End If
 
 	End Sub
@@ -246,7 +246,7 @@ Partial Public Class FrmMain
 			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
 			' The panel shift is passed to the editor with the original sender and args, so the
 			' editor sees the toolbar as the source.
-			ustrang.am_verschiebePanelsLinks(sender, e)
+			ustrang.starteAutomatikHorizontaleVerschaltungLinks(sender, e)
 		End If
 
 
@@ -263,7 +263,7 @@ Partial Public Class FrmMain
 		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
 			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
-			ustrang.am_verschiebePanelsRechts(sender, e)
+			ustrang.starteAutomatikHorizontaleVerschaltungRechts(sender, e)
 
 		End If
 
@@ -280,7 +280,7 @@ Partial Public Class FrmMain
 		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
 			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
-			ustrang.am_verschiebePanelsHoch(sender, e)
+			ustrang.starteAutomatikVertikaleVerschaltungOben(sender, e)
 
 		End If
 
@@ -298,7 +298,7 @@ Partial Public Class FrmMain
 		If Me.navUserMainFrameUserContainer.SelectedElement IsNot Nothing AndAlso TypeOf Me.navUserMainFrameUserContainer.SelectedElement Is UserStrangverschaltung Then
 
 			Dim ustrang As UserStrangverschaltung = TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung)
-			ustrang.am_verschiebePanelsRunter(sender, e)
+			ustrang.starteAutomatikVertikaleVerschaltungUnten(sender, e)
 
 		End If
 
@@ -317,7 +317,7 @@ Partial Public Class FrmMain
 
 			' Zooming acts on the string view drawing inside the editor, not on the editor itself.
 			TryCast(Me.navUserMainFrameUserContainer.SelectedElement, UserStrangverschaltung).pvMidiStringansicht _
-			  .zoomKB(sender, e)
+			  .RoofElemente1_zoomIn(sender, e)
 
 		End If
 

@@ -455,7 +455,7 @@ Partial Public Module ModPVscout
         Return p_Zeichenflaeche.DachModus
     End Function
 
-    Private Sub SetDachModus(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Modus As Galnelio.Dachzeichnung.enumDachModus)
+    Friend Sub SetDachModus(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Modus As Galnelio.Dachzeichnung.enumDachModus)
         If p_Zeichenflaeche Is Nothing Then Return
         p_Zeichenflaeche.DachModus = p_Modus
     End Sub

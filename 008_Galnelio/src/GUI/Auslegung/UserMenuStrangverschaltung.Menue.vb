@@ -62,5 +62,10 @@ Partial Public Class UserMenuStrangverschaltung
         End Function
     End Class
 
+    ' Die Anlagenauswahl der Leiste und ihre Beschriftung, die das Hauptfenster rechts in der Leiste
+    ' anordnet (FrmMain_Methods_GUI setAktButtonLoc).
+    Friend WithEvents ucAnlage As New Galnelio.Controls.Panel
+    Friend WithEvents lblAnlage As New Galnelio.Controls.Label
+
 End Class
 End Namespace

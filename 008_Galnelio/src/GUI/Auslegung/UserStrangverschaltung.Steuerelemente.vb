@@ -9,5 +9,13 @@ Partial Public Class UserStrangverschaltung
         End Get
     End Property
 
+    ' Das Hauptfenster (FrmMain_Methods_GUI) nennt dieselbe Dachzeichnung, die Stringansicht der Seite,
+    ' pvMidiStringansicht.
+    Friend ReadOnly Property pvMidiStringansicht As Galnelio.Dachzeichnung.UserRoofComplete
+        Get
+            Return Roof1
+        End Get
+    End Property
+
 End Class
 End Namespace
