@@ -22,6 +22,7 @@ Partial Class UserStrangverschaltung
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.grpRoof = New Galnelio.Controls.GroupBoxLanguage()
+        Me.Roof1 = New Galnelio.Dachzeichnung.UserRoofComplete()
         Me.buAuto = New Galnelio.Controls.Button()
         Me.buModuleHinzufuegen = New Galnelio.Controls.Button()
         Me.buStrangDeselektieren = New Galnelio.Controls.Button()
@@ -69,6 +70,10 @@ Partial Class UserStrangverschaltung
         Me.grpRoof.Location = New System.Drawing.Point(216, 0)
         Me.grpRoof.Size = New System.Drawing.Size(392, 290)
         Me.grpRoof.Name = "grpRoof"
+        ' die Dachzeichnung der Seite (Roof1, ihre Stringansicht) füllt die Dachansicht
+        Me.Roof1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Roof1.Name = "Roof1"
+        Me.grpRoof.Controls.Add(Me.Roof1)
         '
         'UserStrangverschaltung
         '

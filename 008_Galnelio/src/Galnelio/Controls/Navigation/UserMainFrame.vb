@@ -215,6 +215,11 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(UserStrangverschaltung1, "UserStrangverschaltung1")
             Me.Controls.Add(UserStrangverschaltung1)
             Me.add("UserStrangverschaltung1", UserStrangverschaltung1)
+            menuUserStrangverschaltung = New GUI.Auslegung.UserMenuStrangverschaltung()
+            ' the string wiring's toolbar stands above its drawing, in the drawing's box, and the main window answers its buttons
+            menuUserStrangverschaltung.Dock = DockStyle.Top
+            UserStrangverschaltung1.grpRoof.Controls.Add(menuUserStrangverschaltung)
+            p_frmMain.addHandlers(menuUserStrangverschaltung)
 
             UserManuelleNachverschaltung1 = New GUI.Auslegung.UserManuelleNachverschaltung
             setzeStandardWerte(UserManuelleNachverschaltung1, "")
