@@ -21,7 +21,7 @@ Public Class B7Test
             Using hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = hauptfenster
                 hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("UserStrangverschaltung1", False)
+                hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
                 Dim seite As GUI.Auslegung.UserStrangverschaltung = DirectCast(hauptfenster.AktivesModul, GUI.Auslegung.UserStrangverschaltung)
                 Dim menue As GUI.Auslegung.UserMenuStrangverschaltung = seite.Roof1.Parent.Controls.OfType(Of GUI.Auslegung.UserMenuStrangverschaltung)().Single()
 

@@ -214,7 +214,9 @@ Partial Public Class UserMainFrame
             UserStrangverschaltung1 = New GUI.Auslegung.UserStrangverschaltung(TryCast(Me.Parent.Parent, FrmMain))
             setzeStandardWerte(UserStrangverschaltung1, "UserStrangverschaltung1")
             Me.Controls.Add(UserStrangverschaltung1)
-            Me.add("UserStrangverschaltung1", UserStrangverschaltung1)
+            ' registered under the screen name of its navigation step ("Strangverschaltung", ModPVscout.buildNavigation), as
+            ' the roof drawing is under "FrmDach"; under "UserStrangverschaltung1" the step found no page
+            Me.add("AuslegungStrangverschaltung", UserStrangverschaltung1)
             menuUserStrangverschaltung = New GUI.Auslegung.UserMenuStrangverschaltung()
             ' the string wiring's toolbar stands above its drawing, in the drawing's box, and the main window answers its buttons
             menuUserStrangverschaltung.Dock = DockStyle.Top
