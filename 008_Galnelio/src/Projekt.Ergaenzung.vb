@@ -532,4 +532,14 @@ Partial Public Class Projekt
         Return ModPVscout.getVerbindungAusDB(p_Anschluss, p_Steckertyp)
     End Function
 
+    ''' <summary>
+    ''' UserVerbrauch.3 (initStandardProfile): die Standardlastprofile des Projekts, die Vorlagen
+    ''' seines Datenjahrs (Lastprofil_Datenjahr) aus der Lastgang-Datenbank (getLastgaengeByJahr).
+    ''' </summary>
+    Public ReadOnly Property Lastprofil_Data As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets
+        Get
+            Return ModPVscout.getLastgaengeByJahr(Lastprofil_Datenjahr)
+        End Get
+    End Property
+
 End Class

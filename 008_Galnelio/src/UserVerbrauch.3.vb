@@ -140,7 +140,7 @@ MARK_ENDOF_FOR:
         Me.Cursor = Cursors.WaitCursor
 
         year = CInt(Me.uctrlVerbrauch_Jahr.Value)
-        path = IO.path_help_files
+        path = Galnelio.Helper.IO.path_help_files
 
         file = String.Empty
         ' Templates exist only for 2013 to 2017. Any other year leaves file empty, and the handler
@@ -162,11 +162,11 @@ MARK_ENDOF_FOR:
             ' The target name is path, help text 67446, the year and help text 209557. Example:
             ' for 2015 the year part is "2015". The open call below must build the same string so
             ' it opens the file just written.
-            Galnelio.Helper.File.DowndloadFile(path & Sprache.MsgHelp(67446) & CStr(year) & Sprache.MsgHelp(209557), file)
+            Galnelio.Helper.IO.DowndloadFile(path & Galnelio.Sprache.Sprache.getText(67446) & CStr(year) & Galnelio.Sprache.Sprache.getText(209557), file)
 
             ' A failure to open is caught and only resets the cursor. No message is shown.
             Try
-                Galnelio.Helper.File.OpenFile(path & Sprache.MsgHelp(67446) & CStr(year) & Sprache.MsgHelp(209557))
+                ModPVscout.StartProcess(path & Galnelio.Sprache.Sprache.getText(67446) & CStr(year) & Galnelio.Sprache.Sprache.getText(209557))
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
             End Try

@@ -80,4 +80,20 @@ Partial Public Class UserVerbrauch
         fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Lastgang.Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), True)
     End Sub
 
+    ' Written from its callers (UserVerbrauch.3, initLastgangTypen: "Look items up by name, not by
+    ' position"): the place of the load-curve type p_Name (its text key) in comboLastgangTyp, -1
+    ' when the list does not offer it.
+    Private Function getLastgangTypIndex(ByVal p_Name As String) As Integer
+        For i As Integer = 0 To Me.comboLastgangTyp.Items.Count - 1
+            Dim l_Eintrag As Galnelio.Controls.ComboBoxItemLanguage = TryCast(Me.comboLastgangTyp.Items(i), Galnelio.Controls.ComboBoxItemLanguage)
+            If l_Eintrag IsNot Nothing AndAlso l_Eintrag.TextKey = p_Name Then Return i
+        Next
+        Return -1
+    End Function
+
+    ' Written from its callers (UserVerbrauch.3, initFarben): the controls lying directly on p_Ctrl.
+    Private Function SubControls(ByVal p_Ctrl As System.Windows.Forms.Control) As System.Windows.Forms.Control.ControlCollection
+        Return p_Ctrl.Controls
+    End Function
+
 End Class

@@ -4,7 +4,7 @@ Partial Public Class UserVerbrauch
     ''' Die Seite hat im Build keinen Designer-Teil (UserVerbrauch.Designer ist nicht im Build): die
     ''' Steuerelemente, die ihr Laden und Speichern (setAktiv/setDeaktiv) liest und setzt, der
     ''' Jahresverbrauch, "Akku beachten" und die Fläche des Lastgangdiagramms mit dem Diagramm und
-    ''' seiner Überschrift, entstehen hier.
+    ''' seiner Überschrift, entstehen hier, dazu die Lastgangvorlage eines Jahres (UserVerbrauch.3).
     ''' </summary>
     Public Sub New()
         MyBase.New()
@@ -13,7 +13,12 @@ Partial Public Class UserVerbrauch
         Me.panDiagrammLastgang = New Galnelio.Controls.Panel() With {.Name = "panDiagrammLastgang", .Location = New System.Drawing.Point(20, 100), .Size = New System.Drawing.Size(700, 350)}
         Me.LabelUeberschrift = New Galnelio.Controls.Label() With {.Name = "LabelUeberschrift", .Dock = System.Windows.Forms.DockStyle.Top}
         Me.panDiagrammLastgang.Controls.Add(Me.LabelUeberschrift)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbGesamtverbauchJahr, Me.cbAkkuBeachten, Me.panDiagrammLastgang})
+        ' the template of a load curve for the year chosen beside it (btnHelp_Vorlage_Lastgang_Click,
+        ' which has templates for 2013 to 2017)
+        Me.uctrlVerbrauch_Jahr = New Galnelio.Controls.NumericUpDown() With {.Name = "uctrlVerbrauch_Jahr", .Minimum = 2013, .Maximum = 2017, .Value = 2017, .Location = New System.Drawing.Point(300, 20)}
+        Me.btnHelp_Vorlage_Lastgang = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnHelp_Vorlage_Lastgang", .Location = New System.Drawing.Point(430, 20)}
+        AddHandler Me.btnHelp_Vorlage_Lastgang.Click, AddressOf btnHelp_Vorlage_Lastgang_Click
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbGesamtverbauchJahr, Me.cbAkkuBeachten, Me.uctrlVerbrauch_Jahr, Me.btnHelp_Vorlage_Lastgang, Me.panDiagrammLastgang})
         ' the consumption chart in the chart area, under its heading (initalizeUltraChart)
         initalizeUltraChart()
     End Sub

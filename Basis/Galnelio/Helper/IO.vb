@@ -39,6 +39,25 @@ Namespace Galnelio.Helper
         End Function
 
         ''' <summary>
+        ''' Der Ordner der Hilfedateien, mit Trennzeichen am Ende (die Verbrauchsseite hängt den
+        ''' Dateinamen der Lastgangvorlage direkt an): der Programmordner, wo auch die ReadMe liegt.
+        ''' </summary>
+        Public ReadOnly Property path_help_files As String
+            Get
+                Return AppDomain.CurrentDomain.BaseDirectory
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Legt den Inhalt p_Inhalt (eine Vorlage aus den Ressourcen, etwa eine Lastgangvorlage)
+        ''' als Datei p_Ziel ab; eine Datei dort wird ersetzt. Geschrieben in der Codepage des
+        ''' Systems, wie die Lastgang-Importvorlage der Verbrauchsseite (UserVerbrauch.5).
+        ''' </summary>
+        Public Sub DowndloadFile(ByVal p_Ziel As String, ByVal p_Inhalt As String)
+            System.IO.File.WriteAllText(p_Ziel, p_Inhalt, System.Text.Encoding.Default)
+        End Sub
+
+        ''' <summary>
         ''' Verschiebt eine Datei; eine Datei am Ziel wird ersetzt.
         ''' </summary>
         Public Sub moveFile(ByVal p_Quelle As String, ByVal p_Ziel As String)

@@ -4,6 +4,18 @@ Namespace Galnelio.Berechnung.Elektrik.Lastprofil
         ''' <summary>Die Kopfdaten des Lastgangs (beim Import aus einer CSV-Datei gesetzt).</summary>
         Public Property LastprofilBasics As LastprofilBasics
 
+        ''' <summary>
+        ''' Der technische Name des Lastgangs, unter dem die Verbrauchsseite ihn in die Profilliste
+        ''' stellt und sucht (UserVerbrauch.3, initStandardProfile): die Art seines Profils
+        ''' (LastprofilBasics.Profil.key); ohne Kopfdaten Unbestimmt.
+        ''' </summary>
+        Public ReadOnly Property tech_name As Profil
+            Get
+                If LastprofilBasics Is Nothing OrElse LastprofilBasics.Profil Is Nothing Then Return Profil.Unbestimmt
+                Return LastprofilBasics.Profil.key
+            End Get
+        End Property
+
         Private m_Lastgang As LastgangListeLastwert()
 
         ''' <summary>

@@ -16,5 +16,12 @@ Namespace Galnelio.Berechnung.Elektrik.Lastprofil
                 ArrayLastprofil = value
             End Set
         End Property
+
+        ''' <summary>Die Lastgänge des Jahres (ArrayLastprofil), wie die Verbrauchsseite sie liest (UserVerbrauch.3, initStandardProfile).</summary>
+        Public ReadOnly Property Lastprofil_Data As Lastprofil_Data()
+            Get
+                Return ArrayLastprofil
+            End Get
+        End Property
     End Class
 End Namespace
