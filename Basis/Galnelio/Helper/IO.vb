@@ -44,7 +44,9 @@ Namespace Galnelio.Helper
         ''' </summary>
         Public ReadOnly Property path_help_files As String
             Get
-                Return AppDomain.CurrentDomain.BaseDirectory
+                Dim l_Ordner As String = AppDomain.CurrentDomain.BaseDirectory
+                If l_Ordner.EndsWith(System.IO.Path.DirectorySeparatorChar) Then Return l_Ordner
+                Return l_Ordner & System.IO.Path.DirectorySeparatorChar
             End Get
         End Property
 
