@@ -1,7 +1,8 @@
 Partial Public Class UserVerbrauch
 
     ''' <summary>
-    ''' Die Seite hat im Build keinen Designer-Teil (UserVerbrauch.Designer ist nicht im Build): die
+    ''' Die Seite hat im Build keinen Designer-Teil, der ihre Steuerelemente anlegt (InitializeComponent in
+    ''' UserVerbrauch.Designer legt die einer anderen Fassung an, und nichts ruft es): die
     ''' Steuerelemente, die ihr Laden und Speichern (setAktiv/setDeaktiv) liest und setzt, der
     ''' Jahresverbrauch, "Akku beachten" und die Fläche des Lastgangdiagramms mit dem Diagramm und
     ''' seiner Überschrift, entstehen hier, dazu die Lastgangvorlage eines Jahres (UserVerbrauch.3).
