@@ -167,6 +167,8 @@ Partial Public Module ModPVscout
             FehlerProtokollieren()
         End Try
 
+        CallSetzeStandortListe(g_dlgMain.Standortauswahl, g_StandortListe)
+
         g_dlgMain.setAnsichtAktiv(False)
         g_dlgMain.aktualisiereMenue()
         g_dlgMain.aktualisiereStatusleiste()
