@@ -194,6 +194,43 @@ Namespace GUI.Service
             Me.AktualisiereWirtschaftlichkeit()
         End Sub
 
+        ' Aus den Aufrufern in UserWirtschaftlichkeitsFinanzierung.13 geschrieben (Nutzungsdauer, Zeiträume, Abschreibung).
+
+        ''' <summary>Rechnet nach einer geänderten Eingabe (Zusatzinvestitionen) nach.</summary>
+        Private Sub WirtschaftlichkeitBerechnen()
+            Me.AktualisiereWirtschaftlichkeit()
+        End Sub
+
+        ''' <summary>
+        ''' Die Jahre, in denen die Projektzinsen beginnen können, reichen von der Inbetriebnahme über die
+        ''' neue Nutzungsdauer (SetzeComboStartJahr).
+        ''' </summary>
+        Private Sub AktualisiereNutzungsdauer(ByVal p_Nutzungsdauer As Integer)
+            Me.SetzeComboStartJahr(m_Projekt.Wirtschaftlichkeit.Anlage.InbetriebnahmeJahr, p_Nutzungsdauer)
+        End Sub
+
+        ''' <summary>
+        ''' Abschreibungsdauer und Einspeisevergütungszeitraum reichen höchstens bis zur Nutzungsdauer,
+        ''' die das Projekt schon hält; die Auswahl der Abschreibungsdauer zeigt die Abschreibungsdauer.
+        ''' </summary>
+        Private Sub AktualisiereZeitraum(ByVal p_AbschreibungInJahren As Integer, ByVal p_EinspeiseverguetungszeitraumInJahren As Integer)
+            Dim l_Zeitraeume = m_Projekt.Wirtschaftlichkeit.TechnischeUndFinanzielleDaten
+            l_Zeitraeume.AbschreibungInJahren = Math.Min(p_AbschreibungInJahren, l_Zeitraeume.Nutzungsdauer)
+            l_Zeitraeume.EinspeiseverguetungszeitraumInJahren = Math.Min(p_EinspeiseverguetungszeitraumInJahren, l_Zeitraeume.Nutzungsdauer)
+            Me.ComboBoxAbschreibungsdauer.SelectedItem = l_Zeitraeume.AbschreibungInJahren
+        End Sub
+
+        ''' <summary>
+        ''' Die Abschreibung wird in Prozent (Abschreibungssatz) oder in Jahren (Abschreibungsdauer)
+        ''' angegeben: die Seite zeigt das eine Feld und blendet das andere aus.
+        ''' </summary>
+        Private Sub Umschalten_AbschreibungInProzent(ByVal p_InProzent As Boolean)
+            Me.labAbschreibungssatz.Visible = p_InProzent
+            Me.NumericUpDownAbschreibungssatz.Visible = p_InProzent
+            Me.labAbschreibungsdauer.Visible = Not p_InProzent
+            Me.comboAbschreibungsdauer.Visible = Not p_InProzent
+        End Sub
+
         ''' <summary>Übernimmt die Eingaben der Seite ins Projekt: Leistung und spezifischen Ertrag, die Kredite.</summary>
         Private Sub GetInputValues()
             Me.berechneErtrag()

@@ -118,6 +118,7 @@ Namespace GUI.Service
         Friend WithEvents panelEinkommen As New System.Windows.Forms.Panel
         Friend WithEvents panelKoerperschaftssteuer As New System.Windows.Forms.Panel
         Friend WithEvents labelEinkommenZu_versteuerndes As New Galnelio.Controls.LabelLanguage
+        Friend WithEvents comboEinkommenZu_versteuerndes As New Galnelio.Controls.ComboBoxLanguage
         Friend WithEvents labelZusatzInvestionskosten As New Galnelio.Controls.LabelLanguage
 
         ' Die Eingaben der zweiten bis vierten Vergütungsperiode (Jahr, Beginn, Vergütung).
