@@ -191,11 +191,13 @@ Partial Class FrmKreditkonditionen
 
             variante = m_listeKonditionen(m_SelectedConditionIndex).VariantenListe(iZeile)
             m_Varianten.Add(variante)
+            ' The row's columns are those of a new row (buVariantNeu_Click) and of the save
+            ' (SaveKreditKonditionen): loan amount at 115, payout at 254, nominal rate at 396, term at 544.
             txbBezeichnung.Text = variante.Bezeichnung
-            txbLaufzeit.Text = CStr(variante.Laufzeit)
-            txbTilgungsfrei.Text = CStr(variante.TilgungsfreieJahre)
-            txbZinsbindung.Text = CStr(variante.Zinsbindung)
-            nudZinssatz.Value = variante.Zinssatz
+            txbLaufzeit.Text = CStr(variante.Darlehenssumme)
+            txbTilgungsfrei.Text = CStr(variante.Auszahlung)
+            txbZinsbindung.Text = CStr(variante.Nominalzins)
+            nudZinssatz.Value = variante.Laufzeit
         Next
         m_AnzahlVariante = m_listeKonditionen(m_SelectedConditionIndex).VariantenListe.Count
     End Sub

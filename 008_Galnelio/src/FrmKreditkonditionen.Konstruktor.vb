@@ -11,6 +11,7 @@ Partial Public Class FrmKreditkonditionen
                    ByVal p_VariantenBenutzt As List(Of WirtschaftlichkeitVariante), ByVal p_Konditionen As List(Of WirtschaftlichkeitKondition))
         MyBase.New(p_Parent, String.Empty)
         InitializeComponent()
+        VerbindeSteuerelemente(p_Parent)
         m_listKonditionenBenutzt = p_KonditionenBenutzt
         m_listVariantenBenutzt = p_VariantenBenutzt
         m_listeKonditionen = p_Konditionen
