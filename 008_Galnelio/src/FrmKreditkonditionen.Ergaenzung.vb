@@ -31,7 +31,10 @@ Partial Public Class FrmKreditkonditionen
         AddHandler buKonditionNeu.Click, AddressOf buKonditionNeu_Click
         AddHandler buKonditionLoeschen.Click, AddressOf buKonditionLoeschen_Click
 
-        ' OK prüft, speichert und schließt selbst (buOk_Click): bei ungültiger Eingabe bleibt der Editor offen.
+        ' OK und Übernehmen haben ihren Platz im Designer und ihre Handler; OK prüft, speichert und
+        ' schließt selbst (buOk_Click): bei ungültiger Eingabe bleibt der Editor offen.
+        Me.ShowOkButton = True
+        Me.ShowUebernehmenButton = True
         Me.CloseByOK = False
         AddHandler Me.Ok, AddressOf buOk_Click
         AddHandler Me.Uebernehmen, AddressOf buUebernehmen_Click
