@@ -7,7 +7,7 @@ Partial Class FrmPVSpeicher
 #Region "Form"
 
     Private Sub fillListViewOverview()
-        lvPVSpeicher.Items.Clear()
+        lvListeOverview.Items.Clear()
         If m_PVSpeicherListBenutzer Is Nothing Then Exit Sub
         Dim gesamtIndex As Integer = 1
         For Each speicher As PvSpeicher In m_PVSpeicherListBenutzer
@@ -25,7 +25,7 @@ Partial Class FrmPVSpeicher
 
             gesamtIndex += 1
 
-            lvPVSpeicher.Items.Add(LvItem)
+            lvListeOverview.Items.Add(LvItem)
         Next
     End Sub
 
@@ -49,7 +49,7 @@ Partial Class FrmPVSpeicher
             ' Sized from the overview list so all three lists get the same column widths. The
             ' columns take 23 of 35 units, e.g. width 700 gives 20 per unit and columns of 40,
             ' 140, 180 and 100.
-            Dim gesamtbreite As Integer = lvPVSpeicher.Width / 35
+            Dim gesamtbreite As Integer = lvListeOverview.Width / 35
 
             .Columns.Add(New Galnelio.Controls.ColumnHeader(getpvSpeicherID, 2 * gesamtbreite, HorizontalAlignment.Right))
             .Columns.Add(New Galnelio.Controls.ColumnHeader(getBezeichnung, 7 * gesamtbreite, HorizontalAlignment.Left))
@@ -73,7 +73,7 @@ Partial Class FrmPVSpeicher
             .Font = getFontListView()
             .Clear()
 
-            Dim gesamtbreite As Integer = lvPVSpeicher.Width / 35
+            Dim gesamtbreite As Integer = lvListeOverview.Width / 35
 
             .Columns.Add(New Galnelio.Controls.ColumnHeader(getpvSpeicherID, 2 * gesamtbreite, HorizontalAlignment.Right))
             .Columns.Add(New Galnelio.Controls.ColumnHeader(getBezeichnung, 7 * gesamtbreite, HorizontalAlignment.Left))
@@ -83,7 +83,7 @@ Partial Class FrmPVSpeicher
     End Sub
 
     Private Sub initListViewOverview()
-        With lvPVSpeicher
+        With lvListeOverview
             .FullRowSelect = True
             .Margin = New Padding(20, 5, 20, 0)
             .CheckBoxes = False

@@ -17,17 +17,17 @@ Partial Public Class FrmPVSpeicher
 
         setzeEditiermodus(False)
         If (Not m_PVSpeicherListBenutzer Is Nothing _
-            AndAlso Me.LVBatterie.SelectedItems.Count > 0 _
-            AndAlso Not Me.LVBatterie.SelectedItems(0) Is Nothing) Then
+            AndAlso Me.lvListeOverview.SelectedItems.Count > 0 _
+            AndAlso Not Me.lvListeOverview.SelectedItems(0) Is Nothing) Then
 
             Dim pvSelected As PvSpeicher
             Dim pvCopy As PvSpeicher
 
-            ' The first entry whose name and maker name equal columns 1 and 2 of the selected row
+            ' The first entry whose name and article number equal columns 1 and 2 of the selected row
             ' is taken.
             For Each pvSelected In m_PVSpeicherListBenutzer
-                If pvSelected.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSelected.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                If pvSelected.Name = Me.lvListeOverview.SelectedItems(0).SubItems(1).Text _
+                    AndAlso pvSelected.ArtikelNr = Me.lvListeOverview.SelectedItems(0).SubItems(2).Text Then
 
                     pvCopy = CType(pvSelected.Clone(), PvSpeicher)
 
@@ -105,16 +105,16 @@ Partial Public Class FrmPVSpeicher
         Dim pvSelected As PvSpeicher
         setzeEditiermodus(False)
         If (Not m_PVSpeicherListBenutzer Is Nothing _
-            AndAlso Me.LVBatterie.SelectedItems.Count > 0 _
-            AndAlso Not Me.LVBatterie.SelectedItems(0) Is Nothing) Then
+            AndAlso Me.lvListeOverview.SelectedItems.Count > 0 _
+            AndAlso Not Me.lvListeOverview.SelectedItems(0) Is Nothing) Then
             pvSpeicherliste = New List(Of PvSpeicher)
             ' This is the same list as m_PVSpeicherListBenutzer, so the Remove below changes the
             ' collection the loop runs over.
             pvSpeicherliste = m_PVSpeicherListBenutzer
             For Each pvSelected In pvSpeicherliste
                 ' Delete matches by the item's Tag object, while copy and edit match by the name
-                ' and maker columns.
-                If CType(Me.LVBatterie.SelectedItems(0).Tag, PvSpeicher).Equals(pvSelected) Then
+                ' and article-number columns.
+                If CType(Me.lvListeOverview.SelectedItems(0).Tag, PvSpeicher).Equals(pvSelected) Then
                     ' The editor is cleared before the prompt, so it is empty even if the user
                     ' answers No.
                     If pvSelected.Equals(m_aktuelzuEditierendesPVSpeicher) Then
@@ -148,16 +148,16 @@ Partial Public Class FrmPVSpeicher
 
         setzeEditiermodus(False)
         If (Not m_PVSpeicherListBenutzer Is Nothing _
-            AndAlso Me.LVBatterie.SelectedItems.Count > 0 _
-            AndAlso Not Me.LVBatterie.SelectedItems(0) Is Nothing) Then
+            AndAlso Me.lvListeOverview.SelectedItems.Count > 0 _
+            AndAlso Not Me.lvListeOverview.SelectedItems(0) Is Nothing) Then
 
             ' Reset first, so a row with no matching entry leaves nothing selected for editing.
             m_aktuelzuEditierendesPVSpeicher = Nothing
 
             Dim pvSpeicherEintrag As PvSpeicher
             For Each pvSpeicherEintrag In m_PVSpeicherListBenutzer
-                If pvSpeicherEintrag.Name = Me.LVBatterie.SelectedItems(0).SubItems(1).Text _
-                    AndAlso pvSpeicherEintrag.Hersteller = Me.LVBatterie.SelectedItems(0).SubItems(2).Text Then
+                If pvSpeicherEintrag.Name = Me.lvListeOverview.SelectedItems(0).SubItems(1).Text _
+                    AndAlso pvSpeicherEintrag.ArtikelNr = Me.lvListeOverview.SelectedItems(0).SubItems(2).Text Then
 
                     m_aktuelzuEditierendesPVSpeicher = pvSpeicherEintrag
                     Call schreibeWerte(pvSpeicherEintrag)

@@ -20,10 +20,10 @@ Partial Public Class FrmPVSpeicher
 
         If p_zuEditierendesPvSpeicher IsNot Nothing Then
             With p_zuEditierendesPvSpeicher
-                Me.txtArtikelNr.Text = CStr(.Artikelnummer)
-                Me.txtHersteller.Text = CStr(.Hersteller)
+                Me.tb_Artikelnummer.Text = CStr(.Artikelnummer)
+                Me.tb_Hersteller.Text = CStr(.Hersteller)
                 Me.txtSerie.Text = CStr(.Typbezeichnung)
-                Me.txtArtikelNr.ReadOnly = False
+                Me.tb_Artikelnummer.ReadOnly = False
 
                 Me.txtNennspannung.Text = CStr(Math.Round(.Nennspannung, 1))
                 Me.txtGewicht.Text = CStr(Math.Round(.Gewicht, 1))
@@ -34,46 +34,60 @@ Partial Public Class FrmPVSpeicher
                 If .Nutzkapazitaet <> 0 Then
                     ' Depth of discharge in percent is usable energy over a hundredth of capacity,
                     ' e.g. 8000 / (10000 / 100) = 80. Zero usable energy shows 100.
-                    Me.txtEntladetiefe.Text = CStr(.Nutzkapazitaet / (.Kapazitaet / 100))
+                    Me.tb_DOD.Text = CStr(.Nutzkapazitaet / (.Kapazitaet / 100))
                 Else
-                    Me.txtEntladetiefe.Text = CStr(100)
+                    Me.tb_DOD.Text = CStr(100)
                 End If
 
                 Me.txtFreitext.ReadOnly = False
-                Me.txtArtikelNr.Maske = Enums.Maske.Text
+                Me.tb_Artikelnummer.Maske = Enums.Maske.Text
 
                 'Wirkungsgrad
-                Me.txtWirkungsgradLaden.Text = CStr(.Ladewirkungsgrad * 100)
-                Me.txtWirkungsgradEntladen.Text = CStr(.Entladewirkungsgrad * 100)
+                Me.tb_ETALaden.Text = CStr(.Ladewirkungsgrad * 100)
+                Me.tb_ETAEntladen.Text = CStr(.Entladewirkungsgrad * 100)
 
                 ' Capacity is shown divided by 1000, e.g. 10000 becomes 10.
-                Me.txtKapazitaet.Text = CStr(.Kapazitaet / 1000)
+                Me.tb_Kapazitaet.Text = CStr(.Kapazitaet / 1000)
 
                 'Lebensdauer
-                Me.txtLebensdauer.Text = CStr(.Lebensdauer)
-                Me.txtJahresgarantie.Text = CStr(.Garantie)
+                Me.TextBoxDescValueUnit_Lebensdauer.Text = CStr(.Lebensdauer)
+                Me.TextBoxDescValueUnit_Garantie.Text = CStr(.Garantie)
+                ' Was getBenutzerPVspeicher beim Speichern aus der Maske liest, steht in ihr (ein
+                ' bearbeiteter Speicher verlöre es sonst).
+                If .ArtikelText IsNot Nothing Then
+                    Me.tb_Beschreibung_DE.Text = .ArtikelText.Beschreibung_de_DE
+                    Me.tb_Beschreibung_EN.Text = .ArtikelText.Beschreibung_en_GB
+                End If
+                Me.tb_MaxZyklen.Text = CStr(.Zyklen)
+                Me.UltraTextEditor_Batterietyp.Text = .Batterietyp
+                Me.TextBoxDescValueUnit_Ladeleistung.Text = CStr(.Nennladeleistung)
+                Me.TextBoxDescValueUnit_Entladeleistung.Text = CStr(.Nennentladeleistung)
+                Me.cb_Foerderfaehig.Checked = .Foerderfaehig
+                Me.CheckBox_Erweiterbar.Checked = .Erweiterbar
+                Me.CheckBox_Wechselrichter.Checked = .WechselrichterIntegriert
+                Me.CheckBox_Laderegler.Checked = .LadereglerIntegriert
 
                 ' Only a positive limit other than Decimal.MaxValue and 9999 counts as set.
                 ' Otherwise the checkbox is cleared, the field is disabled and shows 0.
                 If .MaxLadeleistung > 0 AndAlso .MaxLadeleistung <> CDbl(Decimal.MaxValue) AndAlso .MaxLadeleistung <> 9999 Then
                     Me.chkMaxLadeleistung.Checked = True
-                    Me.txtMaxLadeleistung.Enabled = True
-                    Me.txtMaxLadeleistung.Text = CStr(.MaxLadeleistung)
+                    Me.tb_MaxLadeLesitung.Enabled = True
+                    Me.tb_MaxLadeLesitung.Text = CStr(.MaxLadeleistung)
                 Else
                     Me.chkMaxLadeleistung.Checked = False
-                    Me.txtMaxLadeleistung.Enabled = False
-                    Me.txtMaxLadeleistung.Value = CStr(0)
+                    Me.tb_MaxLadeLesitung.Enabled = False
+                    Me.tb_MaxLadeLesitung.Value = CStr(0)
                 End If
 
                 ' Same rule as the charge limit, but the excluded value here is 999.
                 If .MaxEntladeleistung > 0 AndAlso .MaxEntladeleistung <> CDbl(Decimal.MaxValue) AndAlso .MaxEntladeleistung <> 999 Then
                     Me.chkMaxEntladeleistung.Checked = True
-                    Me.txtMaxEntladeleistung.Enabled = True
-                    Me.txtMaxEntladeleistung.Text = CStr(.MaxEntladeleistung)
+                    Me.tb_MaxEntladeLesitung.Enabled = True
+                    Me.tb_MaxEntladeLesitung.Text = CStr(.MaxEntladeleistung)
                 Else
                     Me.chkMaxEntladeleistung.Checked = False
-                    Me.txtMaxEntladeleistung.Enabled = False
-                    Me.txtMaxEntladeleistung.Value = CStr(0)
+                    Me.tb_MaxEntladeLesitung.Enabled = False
+                    Me.tb_MaxEntladeLesitung.Value = CStr(0)
                 End If
 
                 Me.txtAnzahlZellen.Text = CStr(.AnzahlZellen)
@@ -107,17 +121,17 @@ Partial Public Class FrmPVSpeicher
                     tmpBerechnungssystem = Typ.PVSpeicherBerechnungssystem.DC_SYSTEM
                 End If
 
-                If Me.cboSystem.Items.Count > 0 Then
-                    For j As Integer = 0 To Me.cboSystem.Items.Count - 1
-                        If Object.Equals(CType(Me.cboSystem.Items(j), Typ.PVSpeicherBerechnungssystem), tmpBerechnungssystem) Then
-                            Me.cboSystem.SelectedIndex = j
+                If Me.comboSystemArt.Items.Count > 0 Then
+                    For j As Integer = 0 To Me.comboSystemArt.Items.Count - 1
+                        If Object.Equals(CType(Me.comboSystemArt.Items(j), Typ.PVSpeicherBerechnungssystem), tmpBerechnungssystem) Then
+                            Me.comboSystemArt.SelectedIndex = j
                         End If
                     Next
                 End If
 
                 ' This must run after the system is selected and after PV charging was loaded. For
                 ' AC it overrides the stored PV charging flag with off and locks the checkbox.
-                If Object.Equals(Me.cboSystem.SelectedItem, Typ.PVSpeicherBerechnungssystem.AC_SYSTEM) Then
+                If Object.Equals(Me.comboSystemArt.SelectedItem, Typ.PVSpeicherBerechnungssystem.AC_SYSTEM) Then
                     Me.chkPvLadung.Checked = False
                     Me.chkPvLadung.Enabled = False
                 End If
@@ -129,21 +143,27 @@ Partial Public Class FrmPVSpeicher
 
             Me.aktualisiereFreigabe()
         Else
-            Me.txtArtikelNr.Text = String.Empty
-            Me.txtHersteller.Text = String.Empty
+            Me.tb_Artikelnummer.Text = String.Empty
+            Me.tb_Hersteller.Text = String.Empty
             Me.txtSerie.Text = String.Empty
             Me.txtNennspannung.Text = String.Empty
             Me.txtGewicht.Text = String.Empty
             Me.txtNotiz.Text = String.Empty
             Me.txtFreitext.Text = String.Empty
-            Me.txtEntladetiefe.Text = String.Empty
-            Me.txtWirkungsgradLaden.Text = String.Empty
-            Me.txtWirkungsgradEntladen.Text = String.Empty
-            Me.txtKapazitaet.Text = String.Empty
-            Me.txtLebensdauer.Text = String.Empty
-            Me.txtJahresgarantie.Text = String.Empty
-            Me.txtMaxLadeleistung.Text = String.Empty
-            Me.txtMaxEntladeleistung.Text = String.Empty
+            Me.tb_DOD.Text = String.Empty
+            Me.tb_ETALaden.Text = String.Empty
+            Me.tb_ETAEntladen.Text = String.Empty
+            Me.tb_Kapazitaet.Text = String.Empty
+            Me.TextBoxDescValueUnit_Lebensdauer.Text = String.Empty
+            Me.TextBoxDescValueUnit_Garantie.Text = String.Empty
+            Me.tb_Beschreibung_DE.Text = String.Empty
+            Me.tb_Beschreibung_EN.Text = String.Empty
+            Me.tb_MaxZyklen.Text = String.Empty
+            Me.UltraTextEditor_Batterietyp.Text = String.Empty
+            Me.TextBoxDescValueUnit_Ladeleistung.Text = String.Empty
+            Me.TextBoxDescValueUnit_Entladeleistung.Text = String.Empty
+            Me.tb_MaxLadeLesitung.Text = String.Empty
+            Me.tb_MaxEntladeLesitung.Text = String.Empty
             Me.txtAnzahlZellen.Text = String.Empty
 
             Me.labSchreibschutz.Checked = False
@@ -155,7 +175,7 @@ Partial Public Class FrmPVSpeicher
 
             ' Both lists need at least one item, because index 0 on an empty ComboBox throws.
             Me.cboStromwert.SelectedIndex = 0
-            Me.cboSystem.SelectedIndex = 0
+            Me.comboSystemArt.SelectedIndex = 0
 
             m_Freigabe = Nothing
             Me.txtLaenderFreigabe.Clear()

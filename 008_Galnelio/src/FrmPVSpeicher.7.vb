@@ -20,47 +20,47 @@ Partial Public Class FrmPVSpeicher
         Dim DerDArfWie As Boolean
 
         neuerPVSpeicher = New PvSpeicher()
-        neuerPVSpeicher.ArtikelNummer = Trim(UltraTextEditor_BenutzerPVArtikelnummerSonS.Text)
-        neuerPVSpeicher.ArtikelText = New ArtikelText(Trim(UltraTextEditor_BenutzerPVName.Text), Trim(UltraTextEditor_BenutzerPVArtikelnummer.Text), String.Empty, String.Empty, String.Empty, String.Empty)
+        neuerPVSpeicher.ArtikelNummer = Trim(tb_Artikelnummer.Text)
+        neuerPVSpeicher.ArtikelText = New ArtikelText(Trim(tb_Beschreibung_DE.Text), Trim(tb_Beschreibung_EN.Text), String.Empty, String.Empty, String.Empty, String.Empty)
         ' Empty fields give zero. CInt rounds halves to even, so 2.5 becomes 2.
-        neuerPVSpeicher.Zyklen = CInt(TextBoxDescValueUnit_Zyklen.getValueAsDecimal(Decimal.Zero))
+        neuerPVSpeicher.Zyklen = CInt(tb_MaxZyklen.getValueAsDecimal(Decimal.Zero))
         neuerPVSpeicher.Lebensdauer = CInt(TextBoxDescValueUnit_Lebensdauer.getValueAsDecimal(Decimal.Zero))
         neuerPVSpeicher.Batterietyp = UltraTextEditor_Batterietyp.Text
 
         ' Usable capacity is set only for a depth of discharge below 100. At 100 or more it stays
         ' 0.0. Example: capacity field 10 at depth 80 gives 10 * 1000 / 100 * 80 = 8000.
-        If TextBoxDescValueUnit_Entladetiefe.getValueAsDecimal(Decimal.Zero) < 100 Then
-            neuerPVSpeicher.Nutzkapazitaet = CDbl(TextBoxDescValueUnit_Kapazitaet.getValueAsDecimal(Decimal.Zero) * 1000 / 100 * TextBoxDescValueUnit_Entladetiefe.getValueAsDecimal(Decimal.Zero))
+        If tb_DOD.getValueAsDecimal(Decimal.Zero) < 100 Then
+            neuerPVSpeicher.Nutzkapazitaet = CDbl(tb_Kapazitaet.getValueAsDecimal(Decimal.Zero) * 1000 / 100 * tb_DOD.getValueAsDecimal(Decimal.Zero))
         Else
             neuerPVSpeicher.Nutzkapazitaet = 0.0
         End If
 
-        neuerPVSpeicher.Hersteller = UltraTextEditor_Hersteller.Text
+        neuerPVSpeicher.Hersteller = tb_Hersteller.Text
         ' Percent becomes a fraction, so 95 gives 0.95.
-        neuerPVSpeicher.Ladewirkungsgrad = CDbl(TextBoxDescValueUnit_Ladewirkungsgrad.getValueAsDecimal(Decimal.Zero) / 100)
-        neuerPVSpeicher.Entladewirkungsgrad = CDbl(TextBoxDescValueUnit_Entladewirkungsgrad.getValueAsDecimal(Decimal.Zero) / 100)
-        neuerPVSpeicher.Kapazitaet = CDbl(TextBoxDescValueUnit_Kapazitaet.getValueAsDecimal(Decimal.Zero) * 1000)
+        neuerPVSpeicher.Ladewirkungsgrad = CDbl(tb_ETALaden.getValueAsDecimal(Decimal.Zero) / 100)
+        neuerPVSpeicher.Entladewirkungsgrad = CDbl(tb_ETAEntladen.getValueAsDecimal(Decimal.Zero) / 100)
+        neuerPVSpeicher.Kapazitaet = CDbl(tb_Kapazitaet.getValueAsDecimal(Decimal.Zero) * 1000)
         neuerPVSpeicher.Nennladeleistung = CDbl(TextBoxDescValueUnit_Ladeleistung.getValueAsDecimal(Decimal.Zero))
         neuerPVSpeicher.Nennentladeleistung = CDbl(TextBoxDescValueUnit_Entladeleistung.getValueAsDecimal(Decimal.Zero))
 
-        If CheckBox_MaxLadeleistung.Checked Then
-            neuerPVSpeicher.MaxLadeleistung = CDbl(TextBoxDescValueUnit_MaxLadeleistung.getValueAsDecimal(Decimal.Zero))
+        If chkMaxLadeleistung.Checked Then
+            neuerPVSpeicher.MaxLadeleistung = CDbl(tb_MaxLadeLesitung.getValueAsDecimal(Decimal.Zero))
         Else
             ' With the box unchecked, the limit is stored as Decimal.MaxValue in Double form
             ' (about 7.9E+28), which acts as "no limit".
             neuerPVSpeicher.MaxLadeleistung = CDbl(Decimal.MaxValue)
         End If
 
-        If CheckBox_MaxEntladeleistung.Checked Then
-            neuerPVSpeicher.MaxEntladeleistung = CDbl(TextBoxDescValueUnit_MaxEntladeleistung.getValueAsDecimal(Decimal.Zero))
+        If chkMaxEntladeleistung.Checked Then
+            neuerPVSpeicher.MaxEntladeleistung = CDbl(tb_MaxEntladeLesitung.getValueAsDecimal(Decimal.Zero))
         Else
             neuerPVSpeicher.MaxEntladeleistung = CDbl(Decimal.MaxValue)
         End If
 
         neuerPVSpeicher.Garantie = CInt(TextBoxDescValueUnit_Garantie.getValueAsDecimal(Decimal.Zero))
-        neuerPVSpeicher.Ersatzstrom = CheckBox_Ersatzstrom.Checked
-        neuerPVSpeicher.Inselfaehig = CheckBox_Inselfaehig.Checked
-        neuerPVSpeicher.Dreiphasig = CheckBox_Dreiphasig.Checked
+        neuerPVSpeicher.Ersatzstrom = chkNotstrom.Checked
+        neuerPVSpeicher.Inselfaehig = chkInselbetrieb.Checked
+        neuerPVSpeicher.Dreiphasig = chkDreiphasig.Checked
         neuerPVSpeicher.Erweiterbar = CheckBox_Erweiterbar.Checked
         neuerPVSpeicher.WechselrichterIntegriert = CheckBox_Wechselrichter.Checked
         neuerPVSpeicher.LadereglerIntegriert = CheckBox_Laderegler.Checked
@@ -68,8 +68,8 @@ Partial Public Class FrmPVSpeicher
         neuerPVSpeicher.Erstellungsdatum = Now
 
         DerDArfWie = False
-        ' Only Entscheidung.JA makes the article eligible. Any other selection gives False.
-        If UltraComboEditor_Foerderfaehig.SelectedItem.DataValue.Equals(Entscheidung.JA) Then
+        ' Only a checked box makes the article eligible.
+        If cb_Foerderfaehig.Checked Then
             DerDArfWie = True
         End If
         neuerPVSpeicher.Foerderfaehig = DerDArfWie
@@ -77,7 +77,7 @@ Partial Public Class FrmPVSpeicher
         berechnungssystem = PVSpeicherBerechnungssystem.DC_SYSTEM
         ' An AC system clears LadereglerIntegriert and overrides the checkbox value set above, so
         ' this step must run after it.
-        If UltraComboEditor_Berechnungssystem.SelectedItem.DataValue.Equals(PVSpeicherBerechnungssystem.AC_SYSTEM) Then
+        If Object.Equals(comboSystemArt.SelectedItem, PVSpeicherBerechnungssystem.AC_SYSTEM) Then
             berechnungssystem = PVSpeicherBerechnungssystem.AC_SYSTEM
             neuerPVSpeicher.LadereglerIntegriert = False
         End If
@@ -203,15 +203,15 @@ Partial Public Class FrmPVSpeicher
     End Function
 
     Private Sub setErrorModulBereitsVorhanden()
-        UltraTextEditor_BenutzerPVArtikelnummerSonS.BackColor = Color.Red
-        UltraTextEditor_BenutzerPVName.BackColor = Color.Red
-        UltraTextEditor_BenutzerPVArtikelnummer.BackColor = Color.Red
+        tb_Artikelnummer.BackColor = Color.Red
+        tb_Beschreibung_DE.BackColor = Color.Red
+        tb_Beschreibung_EN.BackColor = Color.Red
     End Sub
 
     Private Sub resetErrorModulBereitsVorhanden()
-        UltraTextEditor_BenutzerPVArtikelnummerSonS.BackColor = Color.White
-        UltraTextEditor_BenutzerPVName.BackColor = Color.White
-        UltraTextEditor_BenutzerPVArtikelnummer.BackColor = Color.White
+        tb_Artikelnummer.BackColor = Color.White
+        tb_Beschreibung_DE.BackColor = Color.White
+        tb_Beschreibung_EN.BackColor = Color.White
     End Sub
 
     ''' <summary>

@@ -103,17 +103,17 @@ Partial Public Class FrmPVSpeicher
             Else
                   tb_Kapazitaet.BackColor = Drawing.Color.White
             End If
-            If String.IsNullOrEmpty(tb_Ladeleistung.Text) Then
-                  tb_Ladeleistung.BackColor = Drawing.Color.Red
+            If String.IsNullOrEmpty(TextBoxDescValueUnit_Ladeleistung.Text) Then
+                  TextBoxDescValueUnit_Ladeleistung.BackColor = Drawing.Color.Red
                   bOk = False
             Else
-                  tb_Ladeleistung.BackColor = Drawing.Color.White
+                  TextBoxDescValueUnit_Ladeleistung.BackColor = Drawing.Color.White
             End If
-            If String.IsNullOrEmpty(tb_Entladeleistung.Text) Then
-                  tb_Entladeleistung.BackColor = Drawing.Color.Red
+            If String.IsNullOrEmpty(TextBoxDescValueUnit_Entladeleistung.Text) Then
+                  TextBoxDescValueUnit_Entladeleistung.BackColor = Drawing.Color.Red
                   bOk = False
             Else
-                  tb_Entladeleistung.BackColor = Drawing.Color.White
+                  TextBoxDescValueUnit_Entladeleistung.BackColor = Drawing.Color.White
             End If
             Return bOk
       End Function

@@ -24,7 +24,7 @@ Partial Public Class FrmPVSpeicher
 
     ''' <summary>Schaltet die Eingabefelder eines Speichers bearbeitbar oder gesperrt (vor dem Kopieren aus: gesperrt).</summary>
     Private Sub setEditModus(ByVal p_Bearbeitbar As Boolean)
-        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen}
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Artikelnummer, Me.tb_MaxZyklen, Me.tb_DOD, Me.tb_ETALaden, Me.tb_ETAEntladen, Me.tb_Kapazitaet, Me.tb_MaxLadeLesitung, Me.tb_MaxEntladeLesitung, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Garantie, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.UltraTextEditor_Batterietyp, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtAnzahlZellen}
             feld.Enabled = p_Bearbeitbar
         Next
     End Sub
@@ -56,14 +56,17 @@ Partial Public Class FrmPVSpeicher
 
     ''' <summary>Die Eingabefelder, die schreibeWerte füllt, melden ihre Änderung (HasChanged).</summary>
     Private Sub verbindeEingabenMitHasChanged()
-        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen}
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.UltraTextEditor_Batterietyp, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtAnzahlZellen}
             AddHandler feld.TextChanged, AddressOf Me.Eingabe_Geaendert
         Next
-        For Each feld As System.Windows.Forms.CheckBox In New System.Windows.Forms.CheckBox() {Me.chkDreiphasig, Me.chkInselbetrieb, Me.chkMaxEntladeleistung, Me.chkMaxLadeleistung, Me.chkNotstrom, Me.chkPvLadung}
+        For Each feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In New Galnelio.Controls.TextBoxDescValueUnitLanguage() {Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Artikelnummer, Me.tb_MaxZyklen, Me.tb_DOD, Me.tb_ETALaden, Me.tb_ETAEntladen, Me.tb_Kapazitaet, Me.tb_MaxLadeLesitung, Me.tb_MaxEntladeLesitung, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Garantie, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung}
+            AddHandler feld.Changed, AddressOf Me.Eingabe_Geaendert
+        Next
+        For Each feld As System.Windows.Forms.CheckBox In New System.Windows.Forms.CheckBox() {Me.chkDreiphasig, Me.chkInselbetrieb, Me.chkMaxEntladeleistung, Me.chkMaxLadeleistung, Me.chkNotstrom, Me.chkPvLadung, Me.cb_Foerderfaehig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler}
             AddHandler feld.CheckedChanged, AddressOf Me.Eingabe_Geaendert
         Next
         AddHandler Me.cboStromwert.SelectedIndexChanged, AddressOf Me.Eingabe_Geaendert
-        AddHandler Me.cboSystem.SelectedIndexChanged, AddressOf Me.Eingabe_Geaendert
+        AddHandler Me.comboSystemArt.SelectedIndexChanged, AddressOf Me.Eingabe_Geaendert
     End Sub
 
     Private Sub Eingabe_Geaendert(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -191,7 +191,7 @@ Partial Public Class FrmPVSpeicher
     ''' <summary>Bearbeiten und Löschen freigeben oder sperren.</summary>
     Private Sub setzeBearbeitenAktiv(ByVal p_aktiv As Boolean)
         buEdit.Enabled = p_aktiv
-        buDelete.Enabled = p_aktiv
+        buLoeschen.Enabled = p_aktiv
     End Sub
 
     ''' <summary>

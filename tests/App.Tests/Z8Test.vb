@@ -35,13 +35,13 @@ Public Class Z8Test
     Public Sub PVSpeicherEditor_ZuruecksetzenLeertDieFelder()
         Using l_Start As New W18Start()
             Using l_Frm As New FrmPVSpeicher(Nothing, "", New List(Of Galnelio.Artikel.PvSpeicher), New List(Of Galnelio.Artikel.PvSpeicher), New List(Of Galnelio.Artikel.Wechselrichter), New List(Of PVscout.Artikel.Wechselrichter), New Galnelio.Artikel.PvSpeicher, Function(p_Text) p_Text)
-                l_Frm.txtHersteller.Text = "Hersteller Z8"
-                l_Frm.cboSystem.SelectedIndex = 1
+                l_Frm.tb_Hersteller.Text = "Hersteller Z8"
+                l_Frm.comboSystemArt.SelectedIndex = 1
 
                 l_Frm.buReset.PerformClick()
 
-                Assert.Equal(String.Empty, l_Frm.txtHersteller.Text)
-                Assert.Equal(Of Object)(Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM, l_Frm.cboSystem.SelectedItem)
+                Assert.Equal(String.Empty, l_Frm.tb_Hersteller.Text)
+                Assert.Equal(Of Object)(Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM, l_Frm.comboSystemArt.SelectedItem)
                 Assert.Equal(Of Object)(Galnelio.Typ.Entscheidung.JA, l_Frm.cboStromwert.SelectedItem)
                 Assert.False(l_Frm.HasChanged)
             End Using
