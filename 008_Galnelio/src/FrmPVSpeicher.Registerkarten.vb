@@ -2,7 +2,7 @@ Namespace Global.Galnelio
 
     ''' <summary>
     ''' Die Registerkarten des Speicherdialogs, wie FrmPVSpeicher sie aktiviert (aus dem Aufrufer geschrieben): jede Karte
-    ''' trägt ihren Schlüssel als Bezeichnung.
+    ''' trägt als Bezeichnung die ID, unter der FrmDatabase sie anlegt (den Namen ihrer Seite).
     ''' </summary>
     Public NotInheritable Class RK
 
@@ -15,7 +15,7 @@ Namespace Global.Galnelio
         End Class
 
         ''' <summary>Die Übersichtsliste der Speicher.</summary>
-        Public Shared ReadOnly pvspeicherOL As New Registerkarte("pvspeicherOL")
+        Public Shared ReadOnly pvspeicherOL As New Registerkarte(NameOf(FrmDatabase.pOverview))
 
     End Class
 

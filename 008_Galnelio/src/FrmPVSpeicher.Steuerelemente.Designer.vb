@@ -196,10 +196,9 @@
         Me.ComboBoxZuordnung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZuordnung", .Visible = False}
         Me.cboStromwert = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboStromwert", .Visible = False}
         Me.cboSystem = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboSystem", .Visible = False}
-        ' schreibeWerte wählt in ihnen den Stromwert (Entscheidung) und das Berechnungssystem des Speichers und setzt
-        ' sie beim Leeren auf den ersten Eintrag: dieselben Werte in derselben Folge wie fillComboboxen (JA, AC zuerst).
+        ' schreibeWerte wählt in ihr den Stromwert (Entscheidung) des Speichers und setzt sie beim Leeren auf den
+        ' ersten Eintrag (JA); das Berechnungssystem steht in comboSystemArt, die fillComboboxen füllt.
         Me.cboStromwert.Items.AddRange(New Object() {Galnelio.Typ.Entscheidung.JA, Galnelio.Typ.Entscheidung.NEIN})
-        Me.cboSystem.Items.AddRange(New Object() {Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM, Galnelio.Typ.PVSpeicherBerechnungssystem.DC_SYSTEM})
         Me.cb_PSAction = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSAction", .Location = New System.Drawing.Point(8, 1828)}
         Me.cb_PSCount = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSCount", .Location = New System.Drawing.Point(8, 1856)}
         Me.TabContainerDatensaetze = New System.Windows.Forms.TabPage() With {.Name = "TabContainerDatensaetze", .Visible = False}
@@ -248,7 +247,25 @@
         Me.btSuchen = New Galnelio.Controls.ButtonLanguage() With {.Name = "btSuchen", .Visible = False}
         Me.txtLaenderFreigabe = New Galnelio.Controls.TextBox() With {.Name = "txtLaenderFreigabe", .Visible = False}
         Me.cb_Drehstromfaehig = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_Drehstromfaehig", .Location = New System.Drawing.Point(8, 1352)}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListeOverview, Me.lvListeImportExport, Me.lvListeCopy, Me.lv_WRKompatiblitaet, Me.comboSystemArt, Me.comboAktuell, Me.tb_Hersteller, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_Artikelnummer, Me.tb_MaxZyklen, Me.tb_MaxEntladeLesitung, Me.tb_MaxLadeLesitung, Me.tb_ETAEntladen, Me.tb_ETALaden, Me.tb_DOD, Me.tb_Kapazitaet, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buLaenderfreigabe, Me.buCopy, Me.buExport, Me.buImport, Me.buEditNichtEigenePVSpeicher, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultPVSpeicher, Me.buReset, Me.buCloseCopy, Me.bu_WRKompatilitaet, Me.buNone, Me.labAktuell, Me.labSystemArt, Me.upSuche, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.buDelete, Me.buNew, Me.buUebernehmen, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_WRKompatiblitaet, Me.WRWirkungsgrad, Me.WRCount, Me.tb_BetriebsspannungsStart, Me.tb_BetriebsspannungsEnde, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.cb_PSAction, Me.cb_PSCount, Me.TabContainerDatensaetze, Me.tabBetriebsdaten, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkMaxLadeleistung, Me.chkMaxEntladeleistung, Me.chkNotstrom, Me.chkPvLadung, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Batterietyp, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.TextBoxDescValueUnit_Garantie, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher, Me.lvPVSpeicherImportExport, Me.btSuchen, Me.txtLaenderFreigabe, Me.cb_Drehstromfaehig}
+        ' Die Seiten der Basis füllen den Dialog; jede trägt die Steuerelemente, mit denen ihre Routinen arbeiten
+        ' (die Übersicht ihre Liste und Bearbeiten/Löschen, "Bearbeiten" die Maske mit Speichern, Import/Export und
+        ' Kopieren ihre Listen und Knöpfe), in Spalten untereinander.
+        For Each seite As System.Windows.Forms.Panel In New System.Windows.Forms.Panel() {Me.pOverview, Me.pEdit, Me.pImportExport, Me.pCopy}
+            seite.Bounds = New System.Drawing.Rectangle(0, 0, seite.Parent.Width, seite.Parent.Height)
+            seite.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+            seite.AutoScroll = True
+        Next
+        For Each liste As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListeOverview, Me.lvListeImportExport, Me.lvListeCopy}
+            ' initListView* setzen die Höhe auf 16; die Liste behält die Größe, die ihre Seite ihr gibt
+            liste.MinimumSize = New System.Drawing.Size(520, 200)
+        Next
+        legeAufSeite(Me.pOverview, New System.Windows.Forms.Control() {Me.lvListeOverview, Me.buEdit, Me.buLoeschen, Me.buCloseOverview})
+        legeAufSeite(Me.pEdit, New System.Windows.Forms.Control() {Me.labSystemArt, Me.comboSystemArt, Me.labAktuell, Me.comboAktuell, Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Kapazitaet, Me.tb_DOD, Me.tb_ETALaden, Me.tb_ETAEntladen, Me.tb_MaxLadeLesitung, Me.chkMaxLadeleistung, Me.tb_MaxEntladeLesitung, Me.chkMaxEntladeleistung, Me.tb_MaxZyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Garantie, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.UltraTextEditor_Batterietyp, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, Me.cb_Drehstromfaehig, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.chkNotstrom, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, Me.tb_WRKompatiblitaet, Me.bu_WRKompatilitaet, Me.buNone, Me.lv_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, Me.WRWirkungsgrad, Me.WRCount, Me.cb_PSAction, Me.cb_PSCount, Me.tb_BetriebsspannungsStart, Me.tb_BetriebsspannungsEnde, Me.buSave, Me.buReset, Me.buDefaultPVSpeicher, Me.buLaenderfreigabe, Me.buEditNichtEigenePVSpeicher, Me.buCloseEdit})
+        legeAufSeite(Me.pImportExport, New System.Windows.Forms.Control() {Me.lvListeImportExport, Me.buExport, Me.buImport, Me.buCloseImportExport})
+        legeAufSeite(Me.pCopy, New System.Windows.Forms.Control() {Me.upSuche, Me.lvListeCopy, Me.buCopy, Me.buCloseCopy})
+        ' Die übrigen (anderer Fassungen) bleiben verborgen; die beiden Registerseiten TabContainerDatensaetze und
+        ' tabBetriebsdaten liegen auf keinem Formular (eine Registerseite außerhalb eines TabControl blendet sich nicht aus).
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.buDelete, Me.buNew, Me.buUebernehmen, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkPvLadung, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher, Me.lvPVSpeicherImportExport, Me.btSuchen, Me.txtLaenderFreigabe}
             Me.Controls.Add(ctrl)
         Next
         ' Die Steuerelemente rufen ihre Handler (die Teile der Klasse nennen kein Handles).
@@ -281,5 +298,24 @@
         AddHandler Me.rbBenutzerListe.CheckedChanged, AddressOf Me.p_Overview
         AddHandler Me.FormClosing, AddressOf Me.FrmPVModule_FormClosing
     End Sub
+
+    ''' <summary>Legt die Steuerelemente einer Seite in Spalten untereinander (eine neue Spalte, wo die Seite endet).</summary>
+    Private Shared Sub legeAufSeite(ByVal p_Seite As System.Windows.Forms.Control, ByVal p_Steuerelemente As System.Windows.Forms.Control())
+        Dim x As Integer = 8
+        Dim y As Integer = 8
+        Dim spaltenbreite As Integer = 0
+        For Each ctrl As System.Windows.Forms.Control In p_Steuerelemente
+            If y > 8 AndAlso y + ctrl.Height > 300 Then
+                x += spaltenbreite + 12
+                y = 8
+                spaltenbreite = 0
+            End If
+            ctrl.Location = New System.Drawing.Point(x, y)
+            y += ctrl.Height + 4
+            spaltenbreite = Math.Max(spaltenbreite, ctrl.Width)
+            p_Seite.Controls.Add(ctrl)
+        Next
+    End Sub
+
 
 End Class

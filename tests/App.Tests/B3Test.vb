@@ -32,9 +32,6 @@ Public Class B3Test
                 Next
                 l_Frm.TextBoxDescValueUnit_Ladeleistung.Text = "3"
                 l_Frm.TextBoxDescValueUnit_Entladeleistung.Text = "3"
-                ' nothing in the editor shows its save button yet (see the README)
-                l_Frm.buSave.Visible = True
-                l_Frm.buSave.Enabled = True
                 l_Frm.buSave.PerformClick()
 
                 Assert.Same(l_Liste, l_Geschrieben)
