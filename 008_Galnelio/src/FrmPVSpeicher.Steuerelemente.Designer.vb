@@ -186,11 +186,11 @@
         Me.txtAnzahlZellen = New Galnelio.Controls.TextBox() With {.Name = "txtAnzahlZellen", .Visible = False}
         Me.tb_Name = New Galnelio.Controls.TextBox() With {.Name = "tb_Name", .Visible = False}
         Me.tb_Typ = New Galnelio.Controls.TextBox() With {.Name = "tb_Typ", .Visible = False}
-        Me.tb_WRKompatiblitaet = New Galnelio.Controls.TextBox() With {.Name = "tb_WRKompatiblitaet", .Location = New System.Drawing.Point(8, 1744)}
-        Me.WRWirkungsgrad = New Galnelio.Controls.TextBox() With {.Name = "WRWirkungsgrad", .Location = New System.Drawing.Point(8, 1772)}
-        Me.WRCount = New Galnelio.Controls.TextBox() With {.Name = "WRCount", .Location = New System.Drawing.Point(8, 1800)}
-        Me.tb_BetriebsspannungsStart = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsStart", .Location = New System.Drawing.Point(8, 1884)}
-        Me.tb_BetriebsspannungsEnde = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsEnde", .Location = New System.Drawing.Point(8, 1912)}
+        Me.tb_WRKompatiblitaet = New Galnelio.Controls.TextBox() With {.Name = "tb_WRKompatiblitaet"}
+        Me.WRWirkungsgrad = New Galnelio.Controls.TextBox() With {.Name = "WRWirkungsgrad"}
+        Me.WRCount = New Galnelio.Controls.TextBox() With {.Name = "WRCount"}
+        Me.tb_BetriebsspannungsStart = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsStart"}
+        Me.tb_BetriebsspannungsEnde = New Galnelio.Controls.TextBox() With {.Name = "tb_BetriebsspannungsEnde"}
         Me.tb_Ladeleistung = New Galnelio.Controls.TextBox() With {.Name = "tb_Ladeleistung", .Visible = False}
         Me.tb_Entladeleistung = New Galnelio.Controls.TextBox() With {.Name = "tb_Entladeleistung", .Visible = False}
         Me.ComboBoxZuordnung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZuordnung", .Visible = False}
@@ -199,43 +199,43 @@
         ' schreibeWerte wählt in ihr den Stromwert (Entscheidung) des Speichers und setzt sie beim Leeren auf den
         ' ersten Eintrag (JA); das Berechnungssystem steht in comboSystemArt, die fillComboboxen füllt.
         Me.cboStromwert.Items.AddRange(New Object() {Galnelio.Typ.Entscheidung.JA, Galnelio.Typ.Entscheidung.NEIN})
-        Me.cb_PSAction = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSAction", .Location = New System.Drawing.Point(8, 1828)}
-        Me.cb_PSCount = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSCount", .Location = New System.Drawing.Point(8, 1856)}
+        Me.cb_PSAction = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSAction"}
+        Me.cb_PSCount = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cb_PSCount"}
         Me.TabContainerDatensaetze = New System.Windows.Forms.TabPage() With {.Name = "TabContainerDatensaetze", .Visible = False}
         Me.tabBetriebsdaten = New System.Windows.Forms.TabPage() With {.Name = "tabBetriebsdaten", .Visible = False}
         Me.labHinweis = New Galnelio.Controls.LabelLanguage() With {.Name = "labHinweis", .Visible = False}
         Me.labSchreibschutz = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "labSchreibschutz", .Visible = False}
         Me.labFreigabe = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "labFreigabe", .Visible = False}
-        Me.chkMaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxLadeleistung", .Location = New System.Drawing.Point(8, 1520)}
-        Me.chkMaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxEntladeleistung", .Location = New System.Drawing.Point(8, 1548)}
-        Me.chkNotstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkNotstrom", .Location = New System.Drawing.Point(8, 1576)}
+        Me.chkMaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxLadeleistung"}
+        Me.chkMaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkMaxEntladeleistung"}
+        Me.chkNotstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkNotstrom"}
         Me.chkPvLadung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkPvLadung", .Visible = False}
-        Me.chkInselbetrieb = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkInselbetrieb", .Location = New System.Drawing.Point(8, 1604)}
-        Me.chkDreiphasig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDreiphasig", .Location = New System.Drawing.Point(8, 1632)}
+        Me.chkInselbetrieb = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkInselbetrieb"}
+        Me.chkDreiphasig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDreiphasig"}
         Me.CheckBox_MaxLadeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_MaxLadeleistung", .Visible = False}
         Me.CheckBox_MaxEntladeleistung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_MaxEntladeleistung", .Visible = False}
         Me.CheckBox_Ersatzstrom = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Ersatzstrom", .Visible = False}
         Me.CheckBox_Inselfaehig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Inselfaehig", .Visible = False}
         Me.CheckBox_Dreiphasig = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Dreiphasig", .Visible = False}
-        Me.CheckBox_Erweiterbar = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Erweiterbar", .Location = New System.Drawing.Point(8, 1660)}
-        Me.CheckBox_Wechselrichter = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Wechselrichter", .Location = New System.Drawing.Point(8, 1688)}
-        Me.CheckBox_Laderegler = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Laderegler", .Location = New System.Drawing.Point(8, 1716)}
+        Me.CheckBox_Erweiterbar = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Erweiterbar"}
+        Me.CheckBox_Wechselrichter = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Wechselrichter"}
+        Me.CheckBox_Laderegler = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "CheckBox_Laderegler"}
         Me.UltraTextEditor_BenutzerPVArtikelnummerSonS = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVArtikelnummerSonS", .Visible = False}
         Me.UltraTextEditor_BenutzerPVName = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVName", .Visible = False}
         Me.UltraTextEditor_BenutzerPVArtikelnummer = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_BenutzerPVArtikelnummer", .Visible = False}
-        Me.UltraTextEditor_Batterietyp = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_Batterietyp", .Location = New System.Drawing.Point(8, 1492)}
+        Me.UltraTextEditor_Batterietyp = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_Batterietyp"}
         Me.UltraTextEditor_Hersteller = New Infragistics.Win.UltraWinEditors.UltraTextEditor() With {.Name = "UltraTextEditor_Hersteller", .Visible = False}
         Me.TextBoxDescValueUnit_Zyklen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Zyklen", .Visible = False}
-        Me.TextBoxDescValueUnit_Lebensdauer = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Lebensdauer", .Location = New System.Drawing.Point(8, 1380)}
+        Me.TextBoxDescValueUnit_Lebensdauer = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Lebensdauer"}
         Me.TextBoxDescValueUnit_Entladetiefe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladetiefe", .Visible = False}
         Me.TextBoxDescValueUnit_Kapazitaet = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Kapazitaet", .Visible = False}
         Me.TextBoxDescValueUnit_Ladewirkungsgrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Ladewirkungsgrad", .Visible = False}
         Me.TextBoxDescValueUnit_Entladewirkungsgrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladewirkungsgrad", .Visible = False}
-        Me.TextBoxDescValueUnit_Ladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Ladeleistung", .Location = New System.Drawing.Point(8, 1436)}
-        Me.TextBoxDescValueUnit_Entladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladeleistung", .Location = New System.Drawing.Point(8, 1464)}
+        Me.TextBoxDescValueUnit_Ladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Ladeleistung"}
+        Me.TextBoxDescValueUnit_Entladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Entladeleistung"}
         Me.TextBoxDescValueUnit_MaxLadeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_MaxLadeleistung", .Visible = False}
         Me.TextBoxDescValueUnit_MaxEntladeleistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_MaxEntladeleistung", .Visible = False}
-        Me.TextBoxDescValueUnit_Garantie = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Garantie", .Location = New System.Drawing.Point(8, 1408)}
+        Me.TextBoxDescValueUnit_Garantie = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "TextBoxDescValueUnit_Garantie"}
         Me.UltraComboEditor_Foerderfaehig = New Infragistics.Win.UltraWinEditors.UltraComboEditor() With {.Name = "UltraComboEditor_Foerderfaehig", .Visible = False}
         Me.UltraComboEditor_Berechnungssystem = New Infragistics.Win.UltraWinEditors.UltraComboEditor() With {.Name = "UltraComboEditor_Berechnungssystem", .Visible = False}
         Me.grpBox_Daten = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpBox_Daten", .Visible = False}
