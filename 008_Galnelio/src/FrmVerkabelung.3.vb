@@ -29,17 +29,18 @@ Partial Public Class FrmVerkabelung
 
 
     ''' <summary>
-    ''' Connection leads keep their index in the full list, while plugs are numbered consecutively
-    ''' from 0. Runs of any other kind get no row.
+    ''' Runs sold by the metre keep their index in the full list; of the connection leads (each
+    ''' followed by its counterpart with the inverse plug) only the plug side gets a row, numbered
+    ''' consecutively from 0. The write-back (ModPVscout.53) adds the counterparts again.
     ''' </summary>
     Private Sub initWerte(ByVal p_arrKabelStreckenliste As StreckeList)
         Dim intLvzIndex As Integer = 0
 
         Dim intI As Integer
 
-        'Anschlussleitungen mit ihrem Listenindex, Stecker fortlaufend eintragen
+        'Meterware mit ihrem Listenindex, Stecker fortlaufend eintragen
         For intI = 0 To p_arrKabelStreckenliste.Count - 1
-            If p_arrKabelStreckenliste.ToArray()(intI).Streckentyp = Galnelio.Typ.Strecke.ANSCHLUSSLEITUNG Then
+            If p_arrKabelStreckenliste.ToArray()(intI).Streckentyp = Galnelio.Typ.Strecke.METERWARE Then
                 filllv(intI, p_arrKabelStreckenliste(intI))
             ElseIf p_arrKabelStreckenliste.ToArray()(intI).Stecker = Galnelio.Typ.Stecker.STECKER Then
                 filllv(intLvzIndex, p_arrKabelStreckenliste(intI))
@@ -133,7 +134,7 @@ Partial Public Class FrmVerkabelung
             TextBoxEinfacheKabelLaenge.MaxWert = 200
             TextBoxEinfacheKabelLaenge.MinWert = 0
             TextBoxEinfacheKabelLaenge.PruefeMinMax = True
-            TextBoxEinfacheKabelLaenge.Name = "" & p_indexcombo.ToString
+            TextBoxEinfacheKabelLaenge.Name = STR_TEXTBOX_KABELLAENGE & STR_SEPARATOR & p_indexcombo.ToString
             TextBoxEinfacheKabelLaenge.Text = strLaenge
             AddHandler TextBoxEinfacheKabelLaenge.TextChanged, AddressOf tbKabellaenge_TextChanged
             AddHandler TextBoxEinfacheKabelLaenge.Leave, AddressOf tbKabellaenge_Leave
@@ -145,7 +146,7 @@ Partial Public Class FrmVerkabelung
             liVi.SubItems.Add("")
 
             cbLaenge = New Galnelio.Controls.ComboBox
-            cbLaenge.Name = "" & p_indexcombo.ToString
+            cbLaenge.Name = STR_COMBO_KABELLAENGE & STR_SEPARATOR & p_indexcombo.ToString
             cbLaenge.DropDownStyle = ComboBoxStyle.DropDownList
             For Each decLaenge In getListeKabelLaengen_m()
                 cbLaenge.Items.Add(decLaenge.ToString(""))
@@ -171,7 +172,7 @@ Partial Public Class FrmVerkabelung
 
         'Querschnitt (2)
         cbQuerschnitt = New Galnelio.Controls.ComboBox
-        cbQuerschnitt.Name = "" & p_indexcombo.ToString
+        cbQuerschnitt.Name = STR_COMBO_KABELQUERSCHNITT & STR_SEPARATOR & p_indexcombo.ToString
         cbQuerschnitt.DropDownStyle = ComboBoxStyle.DropDownList
 
         ' CDec parses text formatted in the current culture, so it round-trips the stored values.
@@ -199,7 +200,7 @@ Partial Public Class FrmVerkabelung
 
         'Kabeltyp (3)
         cbKabeltyp = New Galnelio.Controls.ComboBox
-        cbKabeltyp.Name = "" & p_indexcombo.ToString
+        cbKabeltyp.Name = STR_COMBO_KABELTYP & STR_SEPARATOR & p_indexcombo.ToString
         cbKabeltyp.DropDownStyle = ComboBoxStyle.DropDownList
 
         ' With bulk cable the type cannot be changed.

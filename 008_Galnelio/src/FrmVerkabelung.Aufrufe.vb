@@ -55,13 +55,21 @@ Namespace Galnelio.Auslegung.Verkabelung
             End Get
         End Property
 
+        ' Das Kabel der Strecke ist ein Kabelartikel oder die Katalogstrecke selbst (KabelStrecke, deren
+        ' Text ihr Typ ist).
         Public ReadOnly Property Kabeltyp As String
             Get
+                If Me.Kabel Is Nothing Then Return String.Empty
                 Dim kabel As Galnelio.Artikel.Kabel = TryCast(Me.Kabel, Galnelio.Artikel.Kabel)
-                If kabel Is Nothing Then Return String.Empty
+                If kabel Is Nothing Then Return Me.Kabel.ToString()
                 Return kabel.Typ
             End Get
         End Property
+
+        ''' <summary>Der Kabeltyp: so zeigt die Auswahl der Kabeltypen (ihre Einträge sind Strecken) die Strecke.</summary>
+        Public Overrides Function ToString() As String
+            Return Kabeltyp
+        End Function
 
         ''' <summary>Setzt die einfache Länge der Strecke in m.</summary>
         Public Sub setLaenge(ByVal p_Laenge_m As Decimal)

@@ -17,11 +17,14 @@ Partial Class FrmVerkabelung
     ' Die Namensteile der eingebetteten Steuerelemente je Kabelstrecke (Länge, Typ, Querschnitt) und
     ' der Trenner vor der Zeilennummer: Länge und Typ heißen wie die Namen in FrmVerkabelung.vb
     ' (c_ControlName…); Querschnitt und Trenner haben dort keinen und halten ihren eigenen Namen.
-    Private Const STR_SEPARATOR As String = "STR_SEPARATOR"
+    ' filllv nennt jedes Steuerelement Namensteil & Trenner & Zeile (z. B. "comboKabeltyp_0"): die
+    ' Handler finden die Nachbarn der Zeile über den Namensteil und die Zeile hinter dem Trenner,
+    ' UserVerkabelungitem.setzeGueltigeKabel liest Typ und Länge unter RESOURCES.GUI_CONST.
+    Friend Const STR_SEPARATOR As String = "_"
     Private Const STR_TEXTBOX_KABELLAENGE As String = c_ControlNameKabelLaenge
     Private Const STR_COMBO_KABELLAENGE As String = c_ControlNameComboKabellaenge
     Private Const STR_COMBO_KABELTYP As String = c_ControlNameComboKabeltyp
-    Private Const STR_COMBO_KABELQUERSCHNITT As String = "STR_COMBO_KABELQUERSCHNITT"
+    Private Const STR_COMBO_KABELQUERSCHNITT As String = "comboKabelquerschnitt"
 
     ' Teil 5 fragt die Namen der Nachbar-Steuerelemente einer Längenauswahl und die Auswahl eines
     ' Kabeltyps unter diesen Namen; Teil 4 hat sie als replaceComboBoxName… und setComboSelectedIndex.

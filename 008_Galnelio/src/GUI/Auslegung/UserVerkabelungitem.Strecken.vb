@@ -74,9 +74,9 @@ End Class
 End Namespace
 
 Namespace GUI.Auslegung.RESOURCES
-    ''' <summary>Die Namen der eingebetteten Steuerelemente der Kabelstreckenliste (Schlüssel mit ihrem eigenen Namen).</summary>
+    ''' <summary>Die Namen der eingebetteten Steuerelemente der Kabelstreckenliste vor der Zeilennummer, wie FrmVerkabelung.filllv sie vergibt.</summary>
     Public Class GUI_CONST
-        Public Const cmbKabeltyp As String = "cmbKabeltyp"
-        Public Const txtEinfacheLaengeID As String = "txtEinfacheLaengeID"
+        Public Const cmbKabeltyp As String = FrmVerkabelung.c_ControlNameComboKabeltyp & FrmVerkabelung.STR_SEPARATOR
+        Public Const txtEinfacheLaengeID As String = FrmVerkabelung.c_ControlNameKabelLaenge & FrmVerkabelung.STR_SEPARATOR
     End Class
 End Namespace
