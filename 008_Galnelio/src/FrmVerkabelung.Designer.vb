@@ -152,6 +152,7 @@ Partial Class FrmVerkabelung
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         Me.MinimumSize = New System.Drawing.Size(642, 349)
         Me.Name = "FrmVerkabelung"
+        Me.ShowOkButton = True
         Me.ShowInTaskbar = True
         Me.Controls.SetChildIndex(Me.buFrmBaseApply, 0)
         Me.Controls.SetChildIndex(Me.buFrmBaseOk, 0)

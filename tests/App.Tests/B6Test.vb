@@ -35,4 +35,40 @@ Public Class B6Test
               End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Der Menüpunkt der Strecke öffnet den Dialog (ShowDialog); eine Länge von 25 m in der ersten
+    ''' Zeile und OK schreiben die Strecken in die Verkabelung der gewählten Kombination.
+    ''' </summary>
+    <Fact>
+    Public Sub Laenge_aus_dem_Dialog_steht_in_der_Verkabelung()
+        plane(Sub(hauptfenster As FrmMain)
+                  Dim zeile As GUI.Auslegung.UserVerkabelungitem = X17Test.finde(Of GUI.Auslegung.UserVerkabelungitem)(hauptfenster)
+                  Dim bild As System.Windows.Forms.PictureBox = zeile.Controls.OfType(Of System.Windows.Forms.PictureBox)().First()
+                  Dim zeit As New System.Windows.Forms.Timer With {.Interval = 200}
+                  Dim okSichtbar As Boolean = False
+                  AddHandler zeit.Tick,
+                      Sub()
+                          Dim dialog As FrmVerkabelung = System.Windows.Forms.Application.OpenForms.OfType(Of FrmVerkabelung)().FirstOrDefault()
+                          If dialog Is Nothing Then Return
+                          zeit.Stop()
+                          dialog.lvKabelstrecken.GetEmbeddedControl(GUI.Auslegung.RESOURCES.GUI_CONST.txtEinfacheLaengeID & "0").Control.Text = "25"
+                          Dim ok As System.Windows.Forms.Control = dialog.Controls.Find("buFrmBaseOk", True)(0)
+                          okSichtbar = ok.Visible
+                          CType(ok, System.Windows.Forms.IButtonControl).PerformClick()
+                      End Sub
+                  Dim vorher As Verkabelung.StreckeList = ModPVscout.g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(0).Verkabelung.KabelStreckeListeArr.getKabelStreckenMitStartIndex(Galnelio.Typ.PerepherieIndex.WR.getWert())
+                  Dim querschnitt As Decimal = CType(vorher.getStrecke(0), Verkabelung.Strecke).getQuerschnitt()
+                  zeit.Start()
+                  bild.ContextMenu.MenuItems(0).MenuItems(0).PerformClick()
+                  zeit.Dispose()
+                  Dim strecken As Verkabelung.StreckeList = ModPVscout.g_projekt.Kombination.getKombination(0).getVerschaltungen(False)(0).Verkabelung.KabelStreckeListeArr.getKabelStreckenMitStartIndex(Galnelio.Typ.PerepherieIndex.WR.getWert())
+                  Assert.True(okSichtbar)
+                  ' Eine neue Liste mit der Länge aus dem Dialog und dem Kabel der Auswahl (Querschnitt wie vorher).
+                  Assert.NotSame(vorher, strecken)
+                  Assert.Equal(vorher.Count, strecken.Count)
+                  Assert.Equal(25.0, strecken.getStrecke(0).EinfacheLaenge_m)
+                  Assert.Equal(querschnitt, CType(strecken.getStrecke(0), Verkabelung.Strecke).getQuerschnitt())
+              End Sub)
+    End Sub
+
 End Class

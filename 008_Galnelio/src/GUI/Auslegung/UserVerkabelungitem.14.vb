@@ -31,7 +31,7 @@ Partial Public Class UserVerkabelungitem
                                   ByVal p_ver As Galnelio.Auslegung.Verschaltung)
         ' Without a cable list, no dialog opens and no event is raised.
         If (Not p_kabelStrecke Is Nothing) Then
-            ' m_gueltigeKabel must already hold a list here. It is then replaced by a fresh copy,
+            ' m_gueltigeKabel holds the list of the last dialog (empty at first). It is replaced by a fresh copy,
             ' so the dialog works on its own list.
             m_gueltigeKabel.Clear()
             m_gueltigeKabel = Nothing

@@ -42,7 +42,7 @@ Partial Public Class UserVerkabelungitem
 #Region "Fields"
 
 
-    Private m_gueltigeKabel As List(Of Strecke)
+    Private m_gueltigeKabel As New List(Of Strecke)
 
     Private m_offsetStrichHalbeX As Integer
     Private m_offsetStrichHalbeY As Integer
