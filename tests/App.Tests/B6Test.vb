@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Seite Verkabelung (20 Module zu 400 W, wie Z7Test): der Kabeldialog der Strecke Wechselrichter -
-''' PV-Module zeigt je Strecke aus Meterware eine Zeile (Länge frei, Querschnitt, Kabeltyp).
+''' PV-Module zeigt je Strecke aus Meterware eine Zeile (Länge frei, Querschnitt, Kabeltyp), die
+''' Steuerelemente in ihren Zellen.
 ''' </summary>
 Public Class B6Test
 
@@ -29,6 +30,15 @@ Public Class B6Test
                       Dim liste As Galnelio.Controls.ListView = dialog.lvKabelstrecken
                       Assert.Equal(strecken.Count, liste.Items.Count)
                       Assert.True(liste.Items.Count > 0)
+                      ' Gezeigt steht die Länge (Meterware: ein Textfeld mit der Länge der Strecke) in ihrer Zelle.
+                      dialog.Show()
+                      For i As Integer = 1 To 10
+                          System.Windows.Forms.Application.DoEvents()
+                      Next
+                      Dim laenge As System.Windows.Forms.Control = liste.GetEmbeddedControl(GUI.Auslegung.RESOURCES.GUI_CONST.txtEinfacheLaengeID & "0").Control
+                      Assert.IsType(Of Galnelio.Controls.TextBoxMaskedLanguage)(laenge)
+                      Assert.Equal("10", laenge.Text)
+                      Assert.Equal(liste.Items(0).SubItems(1).Bounds.Location, laenge.Location)
                   Finally
                       dialog.Dispose()
                   End Try
