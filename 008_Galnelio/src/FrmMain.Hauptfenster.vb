@@ -434,10 +434,20 @@ Partial Public Class FrmMain
     End Sub
 
 
-    ''' <summary>Zeigt die Maske p_ctrlName im Inhaltsbereich.</summary>
+    ''' <summary>
+    ''' Zeigt die Maske p_ctrlName im Inhaltsbereich. Gehört ihr Schritt zu einem anderen Hauptbereich als dem
+    ''' gezeigten (der Assistent geht vom letzten Schritt einer Karte zum ersten der nächsten), zeigt die
+    ''' Unternavigation diesen Bereich mit dem Schritt als aktivem, wie ein Klick auf seine Karte.
+    ''' </summary>
     Public Sub ShowUserCtrl(ByVal p_ctrlName As String, ByVal p_VonHistory As Boolean)
         Me.navUserMainFrameUserContainer.setAktive(p_ctrlName)
         If Not p_VonHistory Then
+            Dim gruppe As UserSubNavItemGroup = Me.navUserSubNavContainer.UserSubNavItemGroups.FirstOrDefault(Function(g) g.ItemList.Any(Function(i) i.userControlName = p_ctrlName))
+            If gruppe IsNot Nothing AndAlso gruppe IsNot Me.navUserSubNavContainer.SelectedGroup Then
+                ' erst den Schritt markieren: die Gruppe aktiviert beim Zeigen ihren markierten Schritt
+                gruppe.SetActive(p_ctrlName)
+                Me.navUserSubNavContainer.SetHauptbereichActive(gruppe.Name, False)
+            End If
             Me.navUserSubNavContainer.SetUnterbereichActive(p_ctrlName)
         End If
         Me.aktualisiereStatusleiste()
