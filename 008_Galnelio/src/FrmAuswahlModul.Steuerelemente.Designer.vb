@@ -125,6 +125,14 @@ Partial Public Class FrmAuswahlModul
         ' Die Wahl von Hersteller und Modell: selektiereWerteHerstellerAufGui nimmt diese Handler beim Füllen ab und hängt sie wieder an.
         AddHandler Me.comboModulhersteller.SelectedIndexChanged, AddressOf Me.comboModulhersteller_SelectedIndexChanged
         AddHandler Me.comboModultyp.SelectedIndexChanged, AddressOf Me.comboModultyp_SelectedIndexChanged
+        ' Der Filter meldet sich bei den Handlern dieses Dialogs (FrmAuswahlModul.2); beim Schließen merkt er sich seine Einstellungen.
+        AddHandler Me.UserFilterPVModule1.FilterPVModuleVorsotieren, AddressOf Me.UserFilterPVModule1_FilterPVModuleVorsotieren
+        AddHandler Me.UserFilterPVModule1.FilterPVModuleEinstellungenSpeichern, AddressOf Me.userFilterPVModul_FilterPVModuleEinstellungenSpeichern
+        AddHandler Me.UserFilterPVModule1.FilterPVModuleEinstellungenHolen, AddressOf Me.userFilterPVModul_HoleWerteVonProjekt
+        AddHandler Me.UserFilterPVModule1.SindBenutzerPVModuleVorhanden, AddressOf Me.UserFilterPVModule1_SindBenutzerPVModuleVorhanden
+        AddHandler Me.Closing, AddressOf Me.FrmAuswahlModul_Closing
+        ' Der Filter füllt seine Listen und holt den Filter des Projekts, wie beim Betreten einer Seite (setAktiv).
+        Me.userFilterPVModul.setAktiv()
     End Sub
 
     Private Sub InitializeSteuerelemente()
