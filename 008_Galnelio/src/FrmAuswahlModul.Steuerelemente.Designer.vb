@@ -20,15 +20,10 @@ Partial Public Class FrmAuswahlModul
     Friend WithEvents textModulhersteller As Galnelio.Controls.TextBox
     Friend WithEvents textModultyp As Galnelio.Controls.TextBox
     Friend WithEvents textSteckertyp As Galnelio.Controls.TextBox
-    Friend WithEvents textNennleistung As Galnelio.Controls.TextBox
     Friend WithEvents textIPbewertung As Galnelio.Controls.TextBox
-    Friend WithEvents textGewicht As Galnelio.Controls.TextBox
     Friend WithEvents textMoeglicheLeistung As Galnelio.Controls.TextBox
     Friend WithEvents textModulflaeche As Galnelio.Controls.TextBox
-    Friend WithEvents textModulBreite As Galnelio.Controls.TextBox
     Friend WithEvents textLeistungProQMEinbruch As Galnelio.Controls.TextBox
-    Friend WithEvents textModulhoehe As Galnelio.Controls.TextBox
-    Friend WithEvents textFertigungsart As Galnelio.Controls.TextBox
     Friend WithEvents textEinspeiseverguetung As Galnelio.Controls.TextBox
     Friend WithEvents textLinkHersteller As Galnelio.Controls.TextBox
     Friend WithEvents textLinkInternetdatenblatt As Galnelio.Controls.TextBox
@@ -67,6 +62,41 @@ Partial Public Class FrmAuswahlModul
     Friend ReadOnly Property userFilterPVModul As GUI.PVGenerator.UserFilterPVModule
         Get
             Return Me.UserFilterPVModule1
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Die Zeilen des Designers, in die die Moduldetails gehören (Nennleistung, Breite, Länge, Gewicht, Technologie;
+    ''' die Reihenfolge der Zeilen ist die der benannten Felder von GUI/PVGenerator/FrmAuswahlModul.2, die Hilfeknöpfe
+    ''' stehen neben Breite, Länge und Dicke): schreibeModuldetails schreibt sie unter diesen Namen.
+    ''' </summary>
+    Friend ReadOnly Property textNennleistung As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return Me.Label_LabelDescriptionValueUnitLanguage1
+        End Get
+    End Property
+
+    Friend ReadOnly Property textModulBreite As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return Me.Label_LabelDescriptionValueUnitLanguage5
+        End Get
+    End Property
+
+    Friend ReadOnly Property textModulhoehe As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return Me.Label_LabelDescriptionValueUnitLanguage13
+        End Get
+    End Property
+
+    Friend ReadOnly Property textGewicht As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return Me.Label_LabelDescriptionValueUnitLanguage12
+        End Get
+    End Property
+
+    Friend ReadOnly Property textFertigungsart As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return Me.Label_LabelDescriptionValueUnitLanguage3
         End Get
     End Property
 
@@ -136,6 +166,12 @@ Partial Public Class FrmAuswahlModul
     End Sub
 
     Private Sub InitializeSteuerelemente()
+        ' schreibeModuldetails schreibt den Wert mit seiner Einheit als Text (ToWpString ...): die Zeilen zeigen ihn so.
+        Me.textNennleistung.Maske = Galnelio.Globals.Enums.Maske.Text
+        Me.textModulBreite.Maske = Galnelio.Globals.Enums.Maske.Text
+        Me.textModulhoehe.Maske = Galnelio.Globals.Enums.Maske.Text
+        Me.textGewicht.Maske = Galnelio.Globals.Enums.Maske.Text
+        Me.textFertigungsart.Maske = Galnelio.Globals.Enums.Maske.Text
         Me.pnlAuswahl1 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl1", .Visible = False}
         Me.pnlAuswahl2 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl2", .Visible = False}
         Me.pnlAuswahl3 = New Galnelio.Controls.Panel() With {.Name = "pnlAuswahl3", .Visible = False}
@@ -150,15 +186,10 @@ Partial Public Class FrmAuswahlModul
         Me.textModulhersteller = New Galnelio.Controls.TextBox() With {.Name = "textModulhersteller", .Visible = False}
         Me.textModultyp = New Galnelio.Controls.TextBox() With {.Name = "textModultyp", .Visible = False}
         Me.textSteckertyp = New Galnelio.Controls.TextBox() With {.Name = "textSteckertyp", .Visible = False}
-        Me.textNennleistung = New Galnelio.Controls.TextBox() With {.Name = "textNennleistung", .Visible = False}
         Me.textIPbewertung = New Galnelio.Controls.TextBox() With {.Name = "textIPbewertung", .Visible = False}
-        Me.textGewicht = New Galnelio.Controls.TextBox() With {.Name = "textGewicht", .Visible = False}
         Me.textMoeglicheLeistung = New Galnelio.Controls.TextBox() With {.Name = "textMoeglicheLeistung", .Visible = False}
         Me.textModulflaeche = New Galnelio.Controls.TextBox() With {.Name = "textModulflaeche", .Visible = False}
-        Me.textModulBreite = New Galnelio.Controls.TextBox() With {.Name = "textModulBreite", .Visible = False}
         Me.textLeistungProQMEinbruch = New Galnelio.Controls.TextBox() With {.Name = "textLeistungProQMEinbruch", .Visible = False}
-        Me.textModulhoehe = New Galnelio.Controls.TextBox() With {.Name = "textModulhoehe", .Visible = False}
-        Me.textFertigungsart = New Galnelio.Controls.TextBox() With {.Name = "textFertigungsart", .Visible = False}
         Me.textEinspeiseverguetung = New Galnelio.Controls.TextBox() With {.Name = "textEinspeiseverguetung", .Visible = False}
         Me.textLinkHersteller = New Galnelio.Controls.TextBox() With {.Name = "textLinkHersteller", .Visible = False}
         Me.textLinkInternetdatenblatt = New Galnelio.Controls.TextBox() With {.Name = "textLinkInternetdatenblatt", .Visible = False}
@@ -166,7 +197,7 @@ Partial Public Class FrmAuswahlModul
         Me.textMaxModulhoehe = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "textMaxModulhoehe", .Visible = False}
         Me.LinkModulbild3d = New Galnelio.Controls.LabelLanguage() With {.Name = "LinkModulbild3d", .Visible = False}
         Me.m_pdflink = New Galnelio.Controls.LabelLanguage() With {.Name = "m_pdflink", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.pnlAuswahl1, Me.pnlAuswahl2, Me.pnlAuswahl3, Me.picInfoGarleren1, Me.picInfoGarleren2, Me.picInfoGarleren3, Me.PictureGalnelioModul, Me.PictureDraufsicht, Me.PictureModulbildDraufsicht, Me.textKurzbeschreibung, Me.textHerstellermodellBezeichnung, Me.textModulhersteller, Me.textModultyp, Me.textSteckertyp, Me.textNennleistung, Me.textIPbewertung, Me.textGewicht, Me.textMoeglicheLeistung, Me.textModulflaeche, Me.textModulBreite, Me.textLeistungProQMEinbruch, Me.textModulhoehe, Me.textFertigungsart, Me.textEinspeiseverguetung, Me.textLinkHersteller, Me.textLinkInternetdatenblatt, Me.textMaxModulbreite, Me.textMaxModulhoehe, Me.LinkModulbild3d, Me.m_pdflink}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.pnlAuswahl1, Me.pnlAuswahl2, Me.pnlAuswahl3, Me.picInfoGarleren1, Me.picInfoGarleren2, Me.picInfoGarleren3, Me.PictureGalnelioModul, Me.PictureDraufsicht, Me.PictureModulbildDraufsicht, Me.textKurzbeschreibung, Me.textHerstellermodellBezeichnung, Me.textModulhersteller, Me.textModultyp, Me.textSteckertyp, Me.textIPbewertung, Me.textMoeglicheLeistung, Me.textModulflaeche, Me.textLeistungProQMEinbruch, Me.textEinspeiseverguetung, Me.textLinkHersteller, Me.textLinkInternetdatenblatt, Me.textMaxModulbreite, Me.textMaxModulhoehe, Me.LinkModulbild3d, Me.m_pdflink}
             Me.Controls.Add(ctrl)
         Next
     End Sub

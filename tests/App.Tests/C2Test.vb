@@ -8,7 +8,8 @@ Public Class C2Test
     ''' <summary>
     ''' Den Dialog öffnen, wie der Schritt "Benutzermodule" ihn anlegt, im Filter den Leistungsbereich 350 bis 400 Wp
     ''' anhaken und "Vorsortieren" drücken: zur Wahl stehen nur noch die Module in diesem Bereich (vorher hingen die
-    ''' Ereignisse des Filters an keinem Handler des Dialogs und sein Code las unsichtbare Doppel seiner Eingaben).
+    ''' Ereignisse des Filters an keinem Handler des Dialogs und sein Code las unsichtbare Doppel seiner Eingaben); das
+    ''' gewählte zeigt seine Nennleistung in der Zeile des Designers.
     ''' </summary>
     <Fact>
     Public Sub Modulfilter_im_Dialog_laesst_nur_den_Leistungsbereich_zur_Wahl()
@@ -41,6 +42,10 @@ Public Class C2Test
                         filter.ButtonNavFilter.PerformClick()
 
                         Assert.Equal(New String() {"A-370", "A-400"}, dialog.comboModul.Items.Cast(Of Galnelio.Artikel.PVModul)().Select(Function(m) m.Typ).OrderBy(Function(t) t).ToArray())
+
+                        ' Die Details des gewählten Moduls stehen in der sichtbaren Zeile des Designers (vorher in einem unsichtbaren Feld).
+                        dialog.comboModul.SelectedItem = dialog.comboModul.Items.Cast(Of Galnelio.Artikel.PVModul)().Single(Function(m) m.Typ = "A-370")
+                        Assert.Equal(0.37D.ToString("N2") & " kWp", dialog.Label_LabelDescriptionValueUnitLanguage1.Text)
                     End Using
                 End Using
             End Using
