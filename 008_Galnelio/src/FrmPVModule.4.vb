@@ -18,11 +18,11 @@ Partial Public Class FrmPVModule
 
         For Each thePvModulEnt As Galnelio.Artikel.PVModul In m_PVModuleListBenutzer
 
-            ' A row matches on manufacturer in cell 1 and type designation in cell 2. The first
-            ' matching module in the list wins.
+            ' A row matches on manufacturer in cell 1 and designation (the module's article text) in
+            ' cell 2. The first matching module in the list wins.
             If thePvModulEnt.Hersteller.Equals(Me.dgvPVModule.SelectedRows(0).Cells(1).Value) Then
 
-                If thePvModulEnt.Typ.Equals(Me.dgvPVModule.SelectedRows(0).Cells(2).Value) Then
+                If thePvModulEnt.Bezeichnung.Bezeichnung.Equals(Me.dgvPVModule.SelectedRows(0).Cells(2).Value) Then
 
                     m_aktuelzuEditierendesPvModul = thePvModulEnt
 

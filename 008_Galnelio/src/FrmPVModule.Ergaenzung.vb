@@ -103,11 +103,15 @@ Partial Public Class FrmPVModule
     End Property
 
     ''' <summary>
-    ''' Zeigt ein eigenes PV-Modul in den Eingabefeldern, die getBenutzerPVModul wieder ausliest (aus dem Aufrufer
+    ''' Zeigt ein eigenes PV-Modul in den Eingabefeldern und Auswahlen, die getBenutzerPVModul wieder ausliest (aus dem Aufrufer
     ''' buEdit_Click geschrieben); die Temperaturkoeffizienten stehen als absolute Werte (A/K, V/K) darin.
     ''' </summary>
     Private Sub ZeigePVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
         Me.TextBoxArtikelnummer.Text = p_PVModul.Artikelnummer
+        Me.tb_Hersteller.Text = p_PVModul.Hersteller
+        Me.ComboBoxZellenmaterial.SelectedItem = p_PVModul.Zellenmaterial
+        Me.ComboBoxZellen.SelectedItem = p_PVModul.Technologie
+        Me.ComboBox_Rahmentyp.SelectedItem = p_PVModul.Rahmentyp
         If p_PVModul.Bezeichnung IsNot Nothing Then
             Me.TextBoxBezeichnungDeutsch.Text = p_PVModul.Bezeichnung.Text_DE
             Me.TextBoxBezeichnungEnglisch.Text = p_PVModul.Bezeichnung.Text_EN
@@ -130,7 +134,7 @@ Partial Public Class FrmPVModule
     End Sub
 
     ''' <summary>
-    ''' Die mitgelieferten PV-Module in die Modultabelle (Nr., Hersteller, Typ), wie buEdit_Click sie liest; die
+    ''' Die mitgelieferten PV-Module in die Modultabelle (Nr., Hersteller, Bezeichnung), wie buEdit_Click sie liest; die
     ''' Tabelle wird dabei neu begonnen (aus dem Aufrufer fillListViews geschrieben).
     ''' </summary>
     Private Sub fillListViewMelvaTo()
@@ -138,7 +142,7 @@ Partial Public Class FrmPVModule
         Me.dgvPVModule.Rows.Clear()
         If Me.m_PVModuleListMelvaTo Is Nothing Then Exit Sub
         For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListMelvaTo
-            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.Typ)
+            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.GetModulBezeichnung())
         Next
     End Sub
 
@@ -158,7 +162,7 @@ Partial Public Class FrmPVModule
 
     ''' <summary>
     ''' Die eigenen PV-Module in die Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), die Import-/Exportliste
-    ''' (Nr., Benutzer, Hersteller) und die Modultabelle (Nr., Hersteller, Typ), wie Löschen, Export und buEdit_Click sie lesen.
+    ''' (Nr., Benutzer, Hersteller) und die Modultabelle (Nr., Hersteller, Bezeichnung), wie Löschen, Export und buEdit_Click sie lesen.
     ''' </summary>
     Private Sub fillListViewBenutzer()
         Me.lvListeOverview.Items.Clear()
@@ -172,7 +176,39 @@ Partial Public Class FrmPVModule
             lvItem.Tag = pvModul
             Me.lvListeOverview.Items.Add(lvItem)
             Me.lvListeImportExport.Items.Add(New ListViewItem(New String() {lvItem.Text, pvModul.BenutzerName, pvModul.Hersteller}))
-            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.Typ)
+            Me.dgvPVModule.Rows.Add(CStr(Me.dgvPVModule.Rows.Count + 1), pvModul.Hersteller, pvModul.GetModulBezeichnung())
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die Listen der Übersicht, des Imports/Exports und der Kopie zeigen ihre Zeilen in Spalten, so wie die
+    ''' fill*-Routinen sie füllen (wie die Listen des Speicher-Dialogs, FrmPVSpeicher.initListView*).
+    ''' </summary>
+    Private Sub initListViews()
+        For Each l_Liste As KeyValuePair(Of Galnelio.Controls.ListView, String) In New Dictionary(Of Galnelio.Controls.ListView, String) From {
+                {Me.lvListeOverview, "Bezeichnung"}, {Me.lvListeImportExport, "Benutzer"}, {Me.lvListeCopy, "Benutzer"}}
+            Dim l_Breite As Integer = l_Liste.Key.Width \ 18
+            l_Liste.Key.View = View.Details
+            l_Liste.Key.FullRowSelect = True
+            l_Liste.Key.Columns.Add(New Galnelio.Controls.ColumnHeader(Me.m_toString("Nr"), 2 * l_Breite, HorizontalAlignment.Right))
+            l_Liste.Key.Columns.Add(New Galnelio.Controls.ColumnHeader(Me.m_toString(l_Liste.Value), 9 * l_Breite, HorizontalAlignment.Left))
+            l_Liste.Key.Columns.Add(New Galnelio.Controls.ColumnHeader(Me.m_toString("Hersteller"), 6 * l_Breite, HorizontalAlignment.Left))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die in der Übersicht gewählte Zeile ist die gewählte Zeile der Modultabelle, die buEdit_Click liest (gleicher
+    ''' Hersteller und gleiche Bezeichnung).
+    ''' </summary>
+    Private Sub waehleModulInModultabelle(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.dgvPVModule.ClearSelection()
+        If Me.lvListeOverview.SelectedItems.Count = 0 Then Exit Sub
+        Dim l_Modul As Galnelio.Artikel.PVModul = DirectCast(Me.lvListeOverview.SelectedItems(0).Tag, Galnelio.Artikel.PVModul)
+        For Each l_Zeile As DataGridViewRow In Me.dgvPVModule.Rows
+            If Object.Equals(l_Zeile.Cells(1).Value, l_Modul.Hersteller) AndAlso Object.Equals(l_Zeile.Cells(2).Value, l_Modul.GetModulBezeichnung()) Then
+                l_Zeile.Selected = True
+                Exit Sub
+            End If
         Next
     End Sub
 

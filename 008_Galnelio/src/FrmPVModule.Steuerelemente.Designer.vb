@@ -2,8 +2,8 @@
     Inherits FrmDatabase
 
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
-    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
-    ' die von InitializeComponent.
+    ' erzeugt: Namen einer anderen Fassung. Wo die Maske sie hat, sind sie deren Steuerelemente; die übrigen
+    ' werden hier angelegt und unsichtbar angehängt. Die sichtbare Anordnung bleibt die von InitializeComponent.
     Friend WithEvents txtVPMPP As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtIMPP As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtPMPP As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -68,9 +68,9 @@
     Friend WithEvents textBox_TK_UOC_stc As Galnelio.Controls.TextBox
     Friend WithEvents textBox_TK_Umpp As Galnelio.Controls.TextBox
     Friend WithEvents comboNumberCells As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxZellenmaterial As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxZellen As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBox_Rahmentyp As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents ComboBoxZellenmaterial As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
+    Friend WithEvents ComboBoxZellen As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
+    Friend WithEvents ComboBox_Rahmentyp As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
     Friend WithEvents checkExcelDateien As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents aufdachfaelig_Entscheidungsbox_Textbox As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents PVmoduleKonfigurationTextbox As Galnelio.Controls.TextBox
@@ -107,7 +107,10 @@
             m_PVModuleListMelvaTo = New List(Of Galnelio.Artikel.PVModul)
         End If
         m_defaultModul = p_defaultModul
+        initListViews()
         fillListViews()
+        ' der Dialog öffnet mit der Übersicht (wie der Speicher-Dialog mit seiner ersten Karte)
+        Me.userRegisterkarten.setAktive(NameOf(pOverview))
     End Sub
 
     ''' <summary>
@@ -121,55 +124,68 @@
     Public Delegate Sub schreibePVModuleListeInBenutzerDatenbankEventHandler(ByVal sender As Object, ByVal p_PVModuleListe As List(Of Galnelio.Artikel.PVModul))
 
     Private Sub InitializeSteuerelemente()
-        Me.buExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buExport", .Visible = False}
-        Me.buImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buImport", .Visible = False}
-        Me.buEditNichtEigeneModul = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEditNichtEigeneModul", .Visible = False}
-        Me.buCloseImportExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseImportExport", .Visible = False}
-        Me.buCloseOverview = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseOverview", .Visible = False}
-        Me.buCloseEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseEdit", .Visible = False}
-        Me.buDefaultModul = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDefaultModul", .Visible = False}
-        Me.buReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "buReset", .Visible = False}
-        Me.buCloseCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseCopy", .Visible = False}
-        Me.buLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLoeschen", .Visible = False}
-        Me.buEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEdit", .Visible = False}
+        ' Die Steuerelemente, die die Teile der Klasse unter ihren Namen lesen (FrmPVModule.2/.3.designer deklarieren
+        ' sie), sind die, die InitializeComponent auf die Seiten stellt: Listen, Knöpfe und Suche nach ihrer Seite und
+        ' Stelle, die Eingabefelder nach Zeile und Spalte der Maske (Hersteller, Artikelnummer, Bezeichnung deutsch und
+        ' englisch, Länge, Breite, Dicke, Gewicht; links die MPP-Werte Pmpp, Umpp, Impp, Wirkungsgrad und ihre
+        ' Temperaturkoeffizienten, rechts Preis, Isc, Uoc, maximale Systemspannung und deren Koeffizienten), die
+        ' Auswahlen mit ihren Beschriftungen (Rahmen, Zelltechnologie, Zellmaterial, aktuell).
+        Me.lvListeOverview = Me.ListViewOverview
+        Me.lvListeImportExport = Me.ListViewImportExport
+        Me.lvListeCopy = Me.ListViewCopy
+        Me.upSuche = Me.UserpartArtikelsuche1
+        Me.buLoeschen = Me.ButtonOverview1
+        Me.buEdit = Me.ButtonOverview2
+        Me.buCopy = Me.ButtonOverview3
+        Me.buCloseOverview = Me.ButtonOverview4
         Me.buSave = Me.ButtonEdit1
-        AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
-        Me.buLaenderfreigabe = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLaenderfreigabe", .Visible = False}
-        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy", .Visible = False}
-        Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport", .Visible = False}
-        Me.lvListeCopy = New Galnelio.Controls.ListView() With {.Name = "lvListeCopy", .Visible = False}
-        Me.lvListeOverview = New Galnelio.Controls.ListView() With {.Name = "lvListeOverview", .Visible = False}
-        Me.chkKurzeSeiteKlemmen = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkKurzeSeiteKlemmen", .Visible = False}
-        Me.labHinweisZuDenEinheiten = New Galnelio.Controls.LabelLanguage() With {.Name = "labHinweisZuDenEinheiten", .Visible = False}
-        Me.labAktuell = New Galnelio.Controls.LabelLanguage() With {.Name = "labAktuell", .Visible = False}
-        Me.labZellTechnologie = New Galnelio.Controls.LabelLanguage() With {.Name = "labZellTechnologie", .Visible = False}
-        Me.labModulRahmen = New Galnelio.Controls.LabelLanguage() With {.Name = "labModulRahmen", .Visible = False}
-        Me.labZellMaterial = New Galnelio.Controls.LabelLanguage() With {.Name = "labZellMaterial", .Visible = False}
-        Me.tb_Artikelnummer = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Artikelnummer", .Visible = False}
-        Me.tb_Hersteller = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Hersteller", .Visible = False}
-        Me.tb_Impp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Impp", .Visible = False}
-        Me.tb_Beschreibung_EN = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_EN", .Visible = False}
-        Me.tb_Beschreibung_DE = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Beschreibung_DE", .Visible = False}
-        Me.tb_TKIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_TKIsc", .Visible = False}
-        Me.tb_TKImpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_TKImpp", .Visible = False}
-        Me.tb_Pmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Pmpp", .Visible = False}
-        Me.tb_Isc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Isc", .Visible = False}
-        Me.tb_UmaxSystem = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_UmaxSystem", .Visible = False}
-        Me.tb_TKUmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_TKUmpp", .Visible = False}
-        Me.tb_TKUoc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_TKUoc", .Visible = False}
-        Me.tb_EtaSTC = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_EtaSTC", .Visible = False}
-        Me.tb_Preis = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Preis", .Visible = False}
-        Me.tb_Uoc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Uoc", .Visible = False}
-        Me.tb_Umpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Umpp", .Visible = False}
-        Me.comboAktuell = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboAktuell", .Visible = False}
-        Me.comboModulRamen = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboModulRamen", .Visible = False}
-        Me.comboZellTechnologie = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboZellTechnologie", .Visible = False}
-        Me.comboZellMaterial = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboZellMaterial", .Visible = False}
-        Me.upSuche = New UserpartArtikelsuche() With {.Name = "upSuche", .Visible = False}
-        Me.tb_Dicke = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "tb_Dicke", .Visible = False}
-        Me.tb_Breite = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "tb_Breite", .Visible = False}
-        Me.tb_Laenge = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "tb_Laenge", .Visible = False}
-        Me.tb_Gewicht = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage() With {.Name = "tb_Gewicht", .Visible = False}
+        Me.buDefaultModul = Me.ButtonEdit2
+        Me.buReset = Me.ButtonEdit3
+        Me.buLaenderfreigabe = Me.ButtonEdit4
+        Me.buCloseEdit = Me.ButtonEdit5
+        Me.buExport = Me.ButtonImportExport1
+        Me.buImport = Me.ButtonImportExport2
+        Me.buCloseImportExport = Me.ButtonImportExport3
+        Me.buEditNichtEigeneModul = Me.ButtonCopy1
+        Me.buCloseCopy = Me.ButtonCopy2
+        Me.tb_Hersteller = Me.TextBoxText00
+        Me.tb_Artikelnummer = Me.TextBoxText01
+        Me.tb_Beschreibung_DE = Me.TextBoxText02
+        Me.tb_Beschreibung_EN = Me.TextBoxText03
+        Me.tb_Laenge = Me.TextBoxLength
+        Me.tb_Breite = Me.TextBoxWidth
+        Me.tb_Dicke = Me.TextBoxHeight
+        Me.tb_Gewicht = Me.TextBoxWeight
+        Me.tb_Pmpp = Me.TextBoxValue08
+        Me.tb_Preis = Me.TextBoxValue09
+        Me.tb_Umpp = Me.TextBoxValue10
+        Me.tb_Isc = Me.TextBoxValue11
+        Me.tb_Impp = Me.TextBoxValue12
+        Me.tb_Uoc = Me.TextBoxValue13
+        Me.tb_EtaSTC = Me.TextBoxValue14
+        Me.tb_UmaxSystem = Me.TextBoxValue15
+        Me.tb_TKImpp = Me.TextBoxValue16
+        Me.tb_TKUmpp = Me.TextBoxValue17
+        Me.tb_TKIsc = Me.TextBoxValue18
+        Me.tb_TKUoc = Me.TextBoxValue20
+        Me.comboModulRamen = Me.ComboBoxSelection19
+        Me.labModulRahmen = Me.LabelCaption33
+        Me.comboZellTechnologie = Me.ComboBoxSelection21
+        Me.labZellTechnologie = Me.LabelCaption35
+        Me.comboZellMaterial = Me.ComboBoxSelection22
+        Me.labZellMaterial = Me.LabelCaption37
+        Me.comboAktuell = Me.ComboBoxSelection33
+        Me.labAktuell = Me.LabelCaption32
+        Me.chkKurzeSeiteKlemmen = Me.CheckBoxOption
+        Me.labHinweisZuDenEinheiten = Me.LabelInfo
+        ' Namen einer anderen Fassung für dieselben Knöpfe und Auswahlen: Speichern und Neu (p_Overview schaltet sie
+        ' mit Kopieren und Löschen), der Knopf der Kopierseite (p_Copy), die Auswahlen, die getBenutzerPVModul liest.
+        Me.buSpeichern = Me.buSave
+        Me.buNeuAnlegen = Me.buEdit
+        Me.buKopieren = Me.buEditNichtEigeneModul
+        Me.ComboBox_Rahmentyp = Me.comboModulRamen
+        Me.ComboBoxZellen = Me.comboZellTechnologie
+        Me.ComboBoxZellenmaterial = Me.comboZellMaterial
         Me.txtVPMPP = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtVPMPP", .Visible = False}
         Me.txtIMPP = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtIMPP", .Visible = False}
         Me.txtPMPP = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtPMPP", .Visible = False}
@@ -202,9 +218,6 @@
         Me.txtIsc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtIsc", .Visible = False}
         Me.txtUmpp = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtUmpp", .Visible = False}
         Me.txtUoc = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtUoc", .Visible = False}
-        Me.buKopieren = New Galnelio.Controls.ButtonLanguage() With {.Name = "buKopieren", .Visible = False}
-        Me.buNeuAnlegen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNeuAnlegen", .Visible = False}
-        Me.buSpeichern = New Galnelio.Controls.ButtonLanguage() With {.Name = "buSpeichern", .Visible = False}
         Me.SucheButton = New Galnelio.Controls.ButtonLanguage() With {.Name = "SucheButton", .Visible = False}
         Me.PVmoduleHinzufuegenButton = New Galnelio.Controls.ButtonLanguage() With {.Name = "PVmoduleHinzufuegenButton", .Visible = False}
         Me.PVmoduleKopierenButton = New Galnelio.Controls.ButtonLanguage() With {.Name = "PVmoduleKopierenButton", .Visible = False}
@@ -234,9 +247,6 @@
         Me.textBox_TK_UOC_stc = New Galnelio.Controls.TextBox() With {.Name = "textBox_TK_UOC_stc", .Visible = False}
         Me.textBox_TK_Umpp = New Galnelio.Controls.TextBox() With {.Name = "textBox_TK_Umpp", .Visible = False}
         Me.comboNumberCells = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboNumberCells", .Visible = False}
-        Me.ComboBoxZellenmaterial = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZellenmaterial", .Visible = False}
-        Me.ComboBoxZellen = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxZellen", .Visible = False}
-        Me.ComboBox_Rahmentyp = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBox_Rahmentyp", .Visible = False}
         Me.checkExcelDateien = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "checkExcelDateien", .Visible = False}
         Me.aufdachfaelig_Entscheidungsbox_Textbox = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "aufdachfaelig_Entscheidungsbox_Textbox", .Visible = False}
         Me.PVmoduleKonfigurationTextbox = New Galnelio.Controls.TextBox() With {.Name = "PVmoduleKonfigurationTextbox", .Visible = False}
@@ -252,14 +262,33 @@
         Me.CtETkImpp = New KennwertFeld() With {.Name = "CtETkImpp", .Visible = False}
         Me.CtEIsc = New KennwertFeld() With {.Name = "CtEIsc", .Visible = False}
         Me.CtETkIsc = New KennwertFeld() With {.Name = "CtETkIsc", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.buExport, Me.buImport, Me.buEditNichtEigeneModul, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultModul, Me.buReset, Me.buCloseCopy, Me.buLoeschen, Me.buEdit, Me.buLaenderfreigabe, Me.buCopy, Me.lvListeImportExport, Me.lvListeCopy, Me.lvListeOverview, Me.chkKurzeSeiteKlemmen, Me.labHinweisZuDenEinheiten, Me.labAktuell, Me.labZellTechnologie, Me.labModulRahmen, Me.labZellMaterial, Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Impp, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_TKIsc, Me.tb_TKImpp, Me.tb_Pmpp, Me.tb_Isc, Me.tb_UmaxSystem, Me.tb_TKUmpp, Me.tb_TKUoc, Me.tb_EtaSTC, Me.tb_Preis, Me.tb_Uoc, Me.tb_Umpp, Me.comboAktuell, Me.comboModulRamen, Me.comboZellTechnologie, Me.comboZellMaterial, Me.upSuche, Me.tb_Dicke, Me.tb_Breite, Me.tb_Laenge, Me.tb_Gewicht, Me.txtVPMPP, Me.txtIMPP, Me.txtPMPP, Me.txtVOC, Me.txtBreite, Me.txtLaenge, Me.txtEtaStc, Me.tbdiIMPP, Me.tbdiUMPP, Me.es_Gr, Me.te_Gr, Me.PVmoduleLeerlaufspannungTextbox, Me.TextBoxTkImpp, Me.TextBoxImpp, Me.TextBoxIsc, Me.TextBoxPNenn, Me.TextBoxVmpp, Me.TextBoxTkIsc, Me.TextBoxTkVmpp, Me.TextBoxTkVoc, Me.TextBoxVoc, Me.TextBoxLaenge, Me.TextBoxBreite, Me.TextBoxGewicht, Me.TextBoxHoehe, Me.TextBoxWirkungsgrad, Me.TextBoxMaxSystemspannung, Me.Textbox_Uoc_stc, Me.TxtBoxUmpp, Me.txtIsc, Me.txtUmpp, Me.txtUoc, Me.buKopieren, Me.buNeuAnlegen, Me.buSpeichern, Me.SucheButton, Me.PVmoduleHinzufuegenButton, Me.PVmoduleKopierenButton, Me.lblBearbeiten, Me.labWarningNoName, Me.labWarningWerte, Me.labWarningZellen, Me.tbdiPMPP, Me.tbdiTempKoeffIMPP, Me.tbdiTempKoeffIsc, Me.tbdiIsc, Me.tbdiLaenge, Me.tbdiBreite, Me.tbdiETA, Me.PVmodulesollTextbox, Me.PVmoduleVormontiertTextbox, Me.ModuleMengeTextbox, Me.PVmoduleZellenTextbox, Me.PVmoduleSpannungTextbox, Me.TextBoxArtikelnummer, Me.TextBoxBezeichnungDeutsch, Me.TextBoxBezeichnungEnglisch, Me.TextBoxName, Me.TextBoxBezeichnung, Me.TextBox_TKIsc, Me.TextBox_TKImpp, Me.textBox_TK_UOC_stc, Me.textBox_TK_Umpp, Me.comboNumberCells, Me.ComboBoxZellenmaterial, Me.ComboBoxZellen, Me.ComboBox_Rahmentyp, Me.checkExcelDateien, Me.aufdachfaelig_Entscheidungsbox_Textbox, Me.PVmoduleKonfigurationTextbox, Me.PVmoduleIsTextbox, Me.PVmoduleWirkungsgradTextbox, Me.SollFluss, Me.dgvPVModule, Me.CtEUmpp, Me.CtETkUmpp, Me.CtEUoc, Me.CtETkUoc, Me.CtEImpp, Me.CtETkImpp, Me.CtEIsc, Me.CtETkIsc}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtVPMPP, Me.txtIMPP, Me.txtPMPP, Me.txtVOC, Me.txtBreite, Me.txtLaenge, Me.txtEtaStc, Me.tbdiIMPP, Me.tbdiUMPP, Me.es_Gr, Me.te_Gr, Me.PVmoduleLeerlaufspannungTextbox, Me.Textbox_Uoc_stc, Me.TxtBoxUmpp, Me.txtIsc, Me.txtUmpp, Me.txtUoc, Me.SucheButton, Me.PVmoduleHinzufuegenButton, Me.PVmoduleKopierenButton, Me.lblBearbeiten, Me.labWarningNoName, Me.labWarningWerte, Me.labWarningZellen, Me.tbdiPMPP, Me.tbdiTempKoeffIMPP, Me.tbdiTempKoeffIsc, Me.tbdiIsc, Me.tbdiLaenge, Me.tbdiBreite, Me.tbdiETA, Me.PVmodulesollTextbox, Me.PVmoduleVormontiertTextbox, Me.ModuleMengeTextbox, Me.PVmoduleZellenTextbox, Me.PVmoduleSpannungTextbox, Me.TextBoxName, Me.TextBoxBezeichnung, Me.TextBox_TKIsc, Me.TextBox_TKImpp, Me.textBox_TK_UOC_stc, Me.textBox_TK_Umpp, Me.comboNumberCells, Me.checkExcelDateien, Me.aufdachfaelig_Entscheidungsbox_Textbox, Me.PVmoduleKonfigurationTextbox, Me.PVmoduleIsTextbox, Me.PVmoduleWirkungsgradTextbox, Me.SollFluss, Me.dgvPVModule, Me.CtEUmpp, Me.CtETkUmpp, Me.CtEUoc, Me.CtETkUoc, Me.CtEImpp, Me.CtETkImpp, Me.CtEIsc, Me.CtETkIsc}
             Me.Controls.Add(ctrl)
         Next
-        ' Zellenmaterial und Zelltechnologie der Maske (getBenutzerPVModul liest den gewählten Wert): ihre Werte, vorgewählt "unbekannt".
+        ' Zellenmaterial, Zelltechnologie und Rahmen der Maske (getBenutzerPVModul liest den gewählten Wert): ihre Werte, vorgewählt der erste.
         Me.ComboBoxZellenmaterial.Items.AddRange([Enum].GetValues(GetType(Galnelio.Typ.Zellenmaterial)).Cast(Of Object)().ToArray())
         Me.ComboBoxZellenmaterial.SelectedIndex = 0
         Me.ComboBoxZellen.Items.AddRange([Enum].GetValues(GetType(Galnelio.Typ.Zellen)).Cast(Of Object)().ToArray())
         Me.ComboBoxZellen.SelectedIndex = 0
+        Me.ComboBox_Rahmentyp.Items.AddRange(Galnelio.Typ.PVModulrahmen.getPVModulrahmen())
+        Me.ComboBox_Rahmentyp.SelectedIndex = 0
+        ' Die Seiten schalten beim Wechsel ihre Knöpfe (p_Overview, p_Edit, p_ImportExport, p_Copy); die Knöpfe und Listen
+        ' rufen ihre Handler; jeder Schließen-Knopf schließt den Dialog (buNewClose_Click).
+        AddHandler Me.pOverview.VisibleChanged, AddressOf Me.p_Overview
+        AddHandler Me.pEdit.VisibleChanged, AddressOf Me.p_Edit
+        AddHandler Me.pImportExport.VisibleChanged, AddressOf Me.p_ImportExport
+        AddHandler Me.pCopy.VisibleChanged, AddressOf Me.p_Copy
+        AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
+        AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
+        AddHandler Me.buLoeschen.Click, AddressOf Me.buLoeschen_Click
+        AddHandler Me.buCopy.Click, AddressOf Me.buCopy_Click
+        AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
+        AddHandler Me.buDefaultModul.Click, AddressOf Me.buDefaultModul_Click
+        For Each l_Schliessen As Galnelio.Controls.ButtonLanguage In {Me.buCloseOverview, Me.buCloseEdit, Me.buCloseImportExport, Me.buCloseCopy}
+            AddHandler l_Schliessen.Click, AddressOf Me.buNewClose_Click
+        Next
+        AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
+        AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.waehleModulInModultabelle
         ' Die Knöpfe und Listen von Import/Export, Kopie und Länderfreigabe rufen ihre Handler (FrmPVModule.2).
         AddHandler Me.buLaenderfreigabe.Click, AddressOf Me.buLaenderfreigabe_Click
         AddHandler Me.buEditNichtEigeneModul.Click, AddressOf Me.buEditNichtEigeneModul_Click

@@ -13,7 +13,8 @@ Partial Public Module ModPVscout
     Dim g_historyLength As Integer
     Dim g_historySemaphor As Boolean
     Public SchneeWindlastNeuLaden As Boolean
-    Dim objLanguageString As FrmMain.delegateLanguageString
+    ' die Texte der Datenbank-Dialoge nach Schlüssel, wie bindingDelegations (PVscout/ModPVscout.5, von niemandem gerufen) sie bindet
+    Dim objLanguageString As FrmMain.delegateLanguageString = AddressOf PVscout.Sprache.Sprache.getText
 
     ' *********************************************************************************
     ' * Winkel der Gestelle berechnen

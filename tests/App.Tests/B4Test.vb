@@ -31,7 +31,7 @@ Public Class B4Test
             GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Frm.buEditNichtEigeneModul, {EventArgs.Empty})
 
             Assert.Equal("Modul B4" & ModLanguage.getLanguageStringStatic(83780) & "1", l_Frm.tb_Beschreibung_DE.Text)
-            Assert.Equal("410", l_Frm.tb_Pmpp.Text)
+            Assert.Equal(410D, l_Frm.tb_Pmpp.getValueAsDecimal(0))
             Assert.Equal("Modul B4", l_Modul.Bezeichnung.Text_DE)
             Assert.Null(GetType(FrmPVModule).GetField("m_aktuelzuEditierendesPvModul", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Frm))
         Finally

@@ -475,8 +475,16 @@ Namespace Galnelio.Controls
         <System.ComponentModel.Browsable(False)> _
         Public Property ErrorBackColor As System.Drawing.Color
 
+        ''' <summary>Ein negativer Wert darf eingegeben werden, wie ValuePlusMinusAllowed.</summary>
         <System.ComponentModel.Browsable(False)> _
         Public Property AllowNegative As Boolean
+            Get
+                Return Me.ValuePlusMinusAllowed
+            End Get
+            Set(ByVal value As Boolean)
+                Me.ValuePlusMinusAllowed = value
+            End Set
+        End Property
 
         <System.ComponentModel.Browsable(False)> _
         Public Property AbstandHoehe As Integer
