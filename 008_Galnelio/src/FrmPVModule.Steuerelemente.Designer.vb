@@ -109,8 +109,6 @@
         m_defaultModul = p_defaultModul
         initListViews()
         fillListViews()
-        ' der Dialog öffnet mit der Übersicht (wie der Speicher-Dialog mit seiner ersten Karte)
-        Me.userRegisterkarten.setAktive(NameOf(pOverview))
     End Sub
 
     ''' <summary>

@@ -77,7 +77,11 @@ Namespace Galnelio.Controls.Navigation
         Public Sub addRegisterkarte(ByVal p_Titel As String, ByVal p_ID As String)
             m_Titel.Add(p_Titel)
             m_IDs.Add(p_ID)
-            If m_SelectedID Is Nothing Then m_SelectedID = p_ID
+            ' die erste Karte ist die gewählte: ihr Control wird gezeigt (die Seiten der Dialoge stehen unsichtbar im Designer)
+            If m_SelectedID Is Nothing Then
+                m_SelectedID = p_ID
+                zeigeControls()
+            End If
             Invalidate()
         End Sub
 
