@@ -22,6 +22,7 @@ Partial Public Class FrmAngebotdaten
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeSteuerelemente()
 
         ' Nachdem die InitializeComponent() - Methode anruft wurde, 
         ' wird der Handler für die Enter-Taste im Suchfeld initalisiert

@@ -47,6 +47,8 @@ Partial Public Class FrmMain
 
     Private Sub mIBearbeitenDatenbankenAngebotsdaten_Click(sender As Object, e As EventArgs)
         RaiseEvent SetzeDatenbankenenAngebotdaten(Me)
+        RaiseEvent Angebotsdaten(Me, e)
+        AngebotsdatenEvent = Nothing
     End Sub
 
     Private Sub mIBearbeitenDatenbankenWechselrichter_Click(sender As Object, e As EventArgs)
