@@ -80,7 +80,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
             verguetung = pay_eeg.get_gefoerderte_einspeisevergütung_in_ct_je_kWh(p_Jahr, p_Monat, it, p_Anlagengroesse, String.Empty)
 
-        Catch ex As Exception
+        Catch ex As System.Exception
             Log(ex.Message)
 
         End Try

@@ -36,7 +36,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                                 comboBox.SelectedIndex = index
                             End If
                         End If
-                    Catch ex As Exception
+                    Catch ex As System.Exception
                         MessageBox.Show(ex.Message & "" & ex.StackTrace)
                     End Try
                 Next

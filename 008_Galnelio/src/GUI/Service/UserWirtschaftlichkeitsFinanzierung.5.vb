@@ -93,11 +93,11 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' A new list replaces the old one, so it always holds exactly five entries in the order
         ' year 1 to year 5.
         m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre = New List(Of Integer)
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(txtAufteilungJahr1.Value))
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(txtAufteilungJahr2.Value))
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(txtAufteilungJahr3.Value))
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(txtAufteilungJahr4.Value))
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(txtAufteilungJahr5.Value))
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(nudAufteilungJahr1.Value))
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(nudAufteilungJahr2.Value))
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(nudAufteilungJahr3.Value))
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(nudAufteilungJahr4.Value))
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.AufteilungJahre.Add(CInt(nudAufteilungJahr5.Value))
 
         ' Any non-empty text in the depreciation box saves as declining-balance, so only an empty
         ' box gives linear.

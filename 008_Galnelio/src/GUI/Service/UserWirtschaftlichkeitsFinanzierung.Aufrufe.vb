@@ -63,14 +63,12 @@ Namespace GUI.Service
         End Class
 
         ''' <summary>
-        ''' Übernimmt die Wirtschaftlichkeitsdaten des Projekts auf die Seite: die Kreditkonditionen
-        ''' und die Kredite, die das Projekt trägt.
+        ''' Übernimmt die Wirtschaftlichkeitsdaten des Projekts auf die Seite: die Kreditkonditionen. Die
+        ''' Kredite des Projekts legt InitializeComponent1 Zeile für Zeile an (ShowCreditForm), die jeden
+        ''' parallel zu seinen Controls in m_Credits aufnimmt.
         ''' </summary>
         Private Sub initWirtschaftlichkeit(ByVal p_Wirtschaftlichkeit As Galnelio.Wirtschaftlichkeit.Konverter.Projekt)
             If m_Kreditliste Is Nothing Then Me.InitKreditliste()
-            If p_Wirtschaftlichkeit IsNot Nothing AndAlso p_Wirtschaftlichkeit.Finanzierung IsNot Nothing AndAlso p_Wirtschaftlichkeit.Finanzierung.KreditListe IsNot Nothing Then
-                m_Credits = New List(Of Galnelio.Wirtschaftlichkeit.Konverter.Kredit)(p_Wirtschaftlichkeit.Finanzierung.KreditListe)
-            End If
         End Sub
 
         ''' <summary>

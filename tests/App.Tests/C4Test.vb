@@ -1,0 +1,59 @@
+Imports Xunit
+Imports Galnelio.Wirtschaftlichkeit.Konverter
+Imports Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ
+
+''' <summary>
+''' Die Eingabeseite der Wirtschaftlichkeit (Finanzierung), wie die Navigation sie zeigt: sie lädt die
+''' Wirtschaftlichkeitsdaten des Projekts in ihre Felder, übernimmt die Eingaben ins Projekt, und die
+''' Analyse rechnet mit ihnen.
+''' </summary>
+Public Class C4Test
+
+    ''' <summary>10 kWp, 15.000 EUR, ein Annuitätendarlehen über 10.000 EUR (wie W18WirtschaftlichkeitTest).</summary>
+    Private Shared Function zehnKWp() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        Dim l_Projekt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        l_Projekt.WirtProjektdaten = New Projektdaten With {.Anlagentyp = Typ.Anlagentyp.AufGebaeude, .Anlagengroesse = 10D, .SpezJahresertrag = 950,
+                                                            .InbetriebnahmeJahr = 2013, .InbetriebnahmeMonat = 1, .Nutzungsdauer = 20,
+                                                            .EinspeiseverguetungManuell = 0.17D, .EinspeiseverguetungManuellCombo = 20}
+        Dim l_Finanzierung As New Finanzierung
+        l_Finanzierung.Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal
+        l_Finanzierung.Investitionskosten.GesamtsummePauschal = 15000D
+        Dim l_Kondition As New Kreditkondition("Annuitätendarlehen", 100D, Typ.Tilgungsart.Annuitaet, Typ.Tilgungsfrequenz.Jaehrlich, False, 0D, "Hausbank",
+                                               New List(Of Variante) From {New Variante("10 Jahre", 10, 0, 10, 5D)})
+        l_Finanzierung.KreditListe = New List(Of Kredit) From {New Kredit(10000D, l_Kondition, 0, 0)}
+        l_Projekt.WirtFinanzierung = l_Finanzierung
+        l_Projekt.WirtBetriebskosten = New Betriebskosten With {.Betrieskostenart = BetriebskostenAngabe.Pauschal, .PauschalKosten = 1D}
+        Return l_Projekt
+    End Function
+
+    ''' <summary>
+    ''' Die Seite zeigt die Investition und den Kredit des Projekts; eine Wartung von 200 EUR im
+    ''' Jahr, auf der Seite eingegeben und übernommen, steht in den laufenden Kosten, mit denen die
+    ''' Analyse rechnet (Betriebskosten als Einzelposten statt 1 % pauschal).
+    ''' </summary>
+    <Fact>
+    Public Sub WartungAufDerSeiteReichtInDieAnalyse()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.WirtProjekt = zehnKWp()
+            ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
+                Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                Assert.Equal("15000", l_Seite.txtAnschaffung.Text)
+                Assert.Equal(1, l_Seite.PanelKredite.Controls.OfType(Of Galnelio.Controls.ComboBox)().Count(Function(c) c.Text = "10 Jahre"))
+
+                l_Seite.txtWartung.Text = "200"
+                l_Seite.SaveMe()
+                hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
+                Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
+
+                Assert.Equal(200D, l_Analyse.pnlDiagram.Project.Installation.RunningCosts.Repair)
+                Assert.Equal(200D, l_Analyse.pnlDiagram.Project.RunningCosts(2))
+            End Using
+        End Using
+    End Sub
+
+End Class
