@@ -7,11 +7,12 @@ Partial Public Class FrmKreditkonditionen
 
     ''' <summary>
     ''' Die Namen des Codes zeigen auf die Steuerelemente des Designers an derselben Stelle (Kondition
-    ''' oben, Art des Kredits, Tilgungsfrequenz, Zinssteigerung mit Quicktip und Hinweis, die Knöpfe
+    ''' oben, darunter die Zinsbindung in Jahren, Art des Kredits, Tilgungsfrequenz, Zinssteigerung mit Quicktip und Hinweis, die Knöpfe
     ''' Variante neu, Kondition neu und löschen unten links); die Handler gehen an ihre Steuerelemente.
     ''' </summary>
     Private Sub VerbindeSteuerelemente(ByVal p_Parent As System.Windows.Forms.Form)
         cboKonditionen = ComboBox3
+        tbBindungsdauer = NumericUpDown2
         cboTypKredit = ComboBox1
         cboTilgungsfrequenz = ComboBox2
         checkBoxZinsteigerung = CheckBox1

@@ -5,7 +5,7 @@
 Partial Class FrmKreditkonditionen
     Inherits FrmBase
 
-    Friend WithEvents tbBindungsdauer As New Galnelio.Controls.NumericUpDown
+    Friend WithEvents tbBindungsdauer As Galnelio.Controls.NumericUpDown
     Friend WithEvents nudTilgungsfreieMonate As New Galnelio.Controls.NumericUpDown
     Friend WithEvents CheckBoxTilgungstabelle As New System.Windows.Forms.CheckBox
     Friend WithEvents CheckBoxTilgungsFreiePeriode As New System.Windows.Forms.CheckBox

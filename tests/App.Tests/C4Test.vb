@@ -56,4 +56,37 @@ Public Class C4Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Kreditkonditionen-Editor: die Zinsbindung, die der Anwender im Feld unter der Kondition
+    ''' eingibt, nimmt OK an (ohne sie lehnt OK die Kondition ab) und speichert sie mit der Kondition.
+    ''' </summary>
+    <Fact>
+    Public Sub ZinsbindungImEditorEingegeben()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "c4_" & Guid.NewGuid().ToString("N")))
+        Try
+            Using l_Start As New W18Start()
+                ModPVscout.g_projekt = New Projekt()
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                    IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabase())
+                    Dim l_Konditionen As New List(Of Kreditkondition)
+                    Using l_Editor As New FrmKreditkonditionen(l_Hauptfenster, New List(Of Kreditkondition), New List(Of Variante), l_Konditionen)
+                        l_Editor.Show()
+                        l_Editor.cboKonditionen.Text = "KfW 270"
+                        Dim l_Feld = DirectCast(l_Editor.Controls.Find("NumericUpDown2", True).Single(), Galnelio.Controls.NumericUpDown)
+                        Assert.True(l_Feld.Visible)
+                        l_Feld.Value = 10
+                        DirectCast(l_Editor.Controls.Find("buFrmBaseOk", True).Single(), Galnelio.Controls.ButtonLanguage).PerformClick()
+                        Assert.False(l_Editor.Visible)
+                    End Using
+                    Assert.Equal(10, l_Konditionen.Single().Bindungsdauer)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
 End Class
