@@ -29,7 +29,8 @@ Public Class C4Test
     ''' <summary>
     ''' Die Seite zeigt die Investition und den Kredit des Projekts; eine Wartung von 200 EUR im
     ''' Jahr, auf der Seite eingegeben und übernommen, steht in den laufenden Kosten, mit denen die
-    ''' Analyse rechnet (Betriebskosten als Einzelposten statt 1 % pauschal).
+    ''' Analyse rechnet (Betriebskosten als Einzelposten statt 1 % pauschal); die Aufteilung der
+    ''' Abschreibung füllt das nächste Jahr bis 100 % auf und kommt so ins Projekt.
     ''' </summary>
     <Fact>
     Public Sub WartungAufDerSeiteReichtInDieAnalyse()
@@ -46,7 +47,10 @@ Public Class C4Test
                 Assert.Equal(1, l_Seite.PanelKredite.Controls.OfType(Of Galnelio.Controls.ComboBox)().Count(Function(c) c.Text = "10 Jahre"))
 
                 l_Seite.txtWartung.Text = "200"
+                ' 60 % der Abschreibung im ersten Jahr lassen 40 % für das zweite
+                l_Seite.nudAufteilungJahr1.Value = 60
                 l_Seite.SaveMe()
+                Assert.Equal({60, 40, 0, 0, 0}, ModPVscout.g_projekt.WirtProjekt.Finanzierung.Steuer.AufteilungJahre)
                 hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
                 Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
 

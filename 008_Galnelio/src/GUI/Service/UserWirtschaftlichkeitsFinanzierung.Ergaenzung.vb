@@ -154,6 +154,17 @@ Namespace GUI.Service
             Me.nudAufteilungJahr3 = New Galnelio.Controls.NumericUpDown
             Me.nudAufteilungJahr4 = New Galnelio.Controls.NumericUpDown
             Me.nudAufteilungJahr5 = New Galnelio.Controls.NumericUpDown
+            ' die Aufteilung der Abschreibung auf fünf Jahre: der Designer nennt dieselben Felder NumericUpDownJahr1 und
+            ' TxtJahr5 bis TxtJahr8; ihre Handler verteilen den Rest auf 100 % auf das nächste Jahr
+            Me.NumericUpDownJahr1 = Me.nudAufteilungJahr1
+            Me.TxtJahr5 = Me.nudAufteilungJahr2
+            Me.Txtjahr6 = Me.nudAufteilungJahr3
+            Me.TxtJahr7 = Me.nudAufteilungJahr4
+            Me.TxtJahr8 = Me.nudAufteilungJahr5
+            AddHandler Me.nudAufteilungJahr1.ValueChanged, AddressOf Me.NumericUpDownJahr1_ValueChanged
+            AddHandler Me.nudAufteilungJahr2.ValueChanged, AddressOf Me.NumericUpDownJahr2_ValueChanged
+            AddHandler Me.nudAufteilungJahr3.ValueChanged, AddressOf Me.NumericUpDownJahr3_ValueChanged
+            AddHandler Me.nudAufteilungJahr4.ValueChanged, AddressOf Me.NumericUpDownJahr4_ValueChanged
             Zeile(Me.grpAbschreibung, "Abschreibungsmethode", Me.cboAbschreibungsmethode)
             Zeile(Me.grpAbschreibung, "Nutzungsdauer (Jahre)", Me.numNutzungsdauer)
             Zeile(Me.grpAbschreibung, "Abschreibungssatz (%)", Me.nudAbschreibungssatz)
