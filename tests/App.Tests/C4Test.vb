@@ -30,34 +30,53 @@ Public Class C4Test
     ''' Die Seite zeigt die Investition und den Kredit des Projekts; eine Wartung von 200 EUR im
     ''' Jahr, auf der Seite eingegeben und übernommen, steht in den laufenden Kosten, mit denen die
     ''' Analyse rechnet (Betriebskosten als Einzelposten statt 1 % pauschal); die Aufteilung der
-    ''' Abschreibung füllt das nächste Jahr bis 100 % auf und kommt so ins Projekt.
+    ''' Abschreibung füllt das nächste Jahr bis 100 % auf und kommt so ins Projekt; "Kredite verwalten"
+    ''' öffnet den Kreditkonditionen-Editor.
     ''' </summary>
     <Fact>
     Public Sub WartungAufDerSeiteReichtInDieAnalyse()
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.WirtProjekt = zehnKWp()
-            ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
-                Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
-                Assert.Equal("15000", l_Seite.txtAnschaffung.Text)
-                Assert.Equal(1, l_Seite.PanelKredite.Controls.OfType(Of Galnelio.Controls.ComboBox)().Count(Function(c) c.Text = "10 Jahre"))
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "c4_" & Guid.NewGuid().ToString("N")))
+        Try
+            Using l_Start As New W18Start()
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.WirtProjekt = zehnKWp()
+                ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    Assert.Equal("15000", l_Seite.txtAnschaffung.Text)
+                    Assert.Equal(1, l_Seite.PanelKredite.Controls.OfType(Of Galnelio.Controls.ComboBox)().Count(Function(c) c.Text = "10 Jahre"))
 
-                l_Seite.txtWartung.Text = "200"
-                ' 60 % der Abschreibung im ersten Jahr lassen 40 % für das zweite
-                l_Seite.nudAufteilungJahr1.Value = 60
-                l_Seite.SaveMe()
-                Assert.Equal({60, 40, 0, 0, 0}, ModPVscout.g_projekt.WirtProjekt.Finanzierung.Steuer.AufteilungJahre)
-                hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
-                Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
+                    ' "Kredite verwalten" öffnet den Kreditkonditionen-Editor (geschlossen, sobald er offen ist)
+                    Dim l_Editor As FrmKreditkonditionen = Nothing
+                    Using l_Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+                        AddHandler l_Uhr.Tick, Sub()
+                                                   l_Editor = System.Windows.Forms.Application.OpenForms.OfType(Of FrmKreditkonditionen)().FirstOrDefault()
+                                                   If l_Editor IsNot Nothing Then l_Uhr.Stop() : l_Editor.Close()
+                                               End Sub
+                        l_Uhr.Start()
+                        l_Seite.buKrediteVerwalten.PerformClick()
+                    End Using
+                    Assert.NotNull(l_Editor)
 
-                Assert.Equal(200D, l_Analyse.pnlDiagram.Project.Installation.RunningCosts.Repair)
-                Assert.Equal(200D, l_Analyse.pnlDiagram.Project.RunningCosts(2))
+                    l_Seite.txtWartung.Text = "200"
+                    ' 60 % der Abschreibung im ersten Jahr lassen 40 % für das zweite
+                    l_Seite.nudAufteilungJahr1.Value = 60
+                    l_Seite.SaveMe()
+                    Assert.Equal({60, 40, 0, 0, 0}, ModPVscout.g_projekt.WirtProjekt.Finanzierung.Steuer.AufteilungJahre)
+                    hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
+                    Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
+
+                    Assert.Equal(200D, l_Analyse.pnlDiagram.Project.Installation.RunningCosts.Repair)
+                    Assert.Equal(200D, l_Analyse.pnlDiagram.Project.RunningCosts(2))
+                End Using
             End Using
-        End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
     End Sub
 
     ''' <summary>

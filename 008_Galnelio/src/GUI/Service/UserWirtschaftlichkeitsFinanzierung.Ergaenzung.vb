@@ -178,7 +178,8 @@ Namespace GUI.Service
             Zeile(Me.grpAbschreibung, "Aufteilung Jahr 5 (%)", Me.nudAufteilungJahr5)
 
             ' Finanzierung: Kreditbetrag und Kreditsumme lädt die Seite mit demselben Betrag; die Kreditzeilen
-            ' legt ShowCreditForm in PanelKredite an, removeCreditControls nimmt sie aus pnlNebenkosten
+            ' legt ShowCreditForm in PanelKredite an, removeCreditControls nimmt sie aus pnlNebenkosten, die benutzten
+            ' Konditionen und Varianten für den Kreditkonditionen-Editor liest die Seite aus Panel1
             Me.grpFinanzierung = Gruppe("Finanzierung")
             Me.txtKreditbetrag = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtKreditsumme = Me.txtKreditbetrag
@@ -204,6 +205,7 @@ Namespace GUI.Service
             Me.PanelKredite.Size = New System.Drawing.Size(560, 90)
             Me.PanelKredite.AutoScroll = True
             Me.pnlNebenkosten = Me.PanelKredite
+            Me.Panel1 = Me.PanelKredite
             Me.m_grpCreditparams = Me.grpFinanzierung
             Zeile(Me.grpFinanzierung, "Kreditbetrag (EUR)", Me.txtKreditbetrag)
             Zeile(Me.grpFinanzierung, "Fester Zinssatz (%)", Me.txtFixerZinssatz)
