@@ -9,7 +9,7 @@ Imports Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ
 ''' </summary>
 Public Class C4Test
 
-    ''' <summary>10 kWp, 15.000 EUR, ein Annuitätendarlehen über 10.000 EUR (wie W18WirtschaftlichkeitTest).</summary>
+    ''' <summary>10 kWp, 15.000 EUR, 19 % USt, ein Annuitätendarlehen über 10.000 EUR (wie W18WirtschaftlichkeitTest).</summary>
     Private Shared Function zehnKWp() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         Dim l_Projekt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         l_Projekt.WirtProjektdaten = New Projektdaten With {.Anlagentyp = Typ.Anlagentyp.AufGebaeude, .Anlagengroesse = 10D, .SpezJahresertrag = 950,
@@ -18,6 +18,8 @@ Public Class C4Test
         Dim l_Finanzierung As New Finanzierung
         l_Finanzierung.Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal
         l_Finanzierung.Investitionskosten.GesamtsummePauschal = 15000D
+        l_Finanzierung.Steuer.UmsatzsteuerAbzug = True
+        l_Finanzierung.Steuer.Steuersatz = 19D
         Dim l_Kondition As New Kreditkondition("Annuitätendarlehen", 100D, Typ.Tilgungsart.Annuitaet, Typ.Tilgungsfrequenz.Jaehrlich, False, 0D, "Hausbank",
                                                New List(Of Variante) From {New Variante("10 Jahre", 10, 0, 10, 5D)})
         l_Finanzierung.KreditListe = New List(Of Kredit) From {New Kredit(10000D, l_Kondition, 0, 0)}
@@ -67,11 +69,18 @@ Public Class C4Test
                     l_Seite.nudAufteilungJahr1.Value = 60
                     l_Seite.SaveMe()
                     Assert.Equal({60, 40, 0, 0, 0}, ModPVscout.g_projekt.WirtProjekt.Finanzierung.Steuer.AufteilungJahre)
+                    ' was die Seite geladen hat, schreibt sie unverändert zurück
+                    Assert.Equal(2013, ModPVscout.g_projekt.WirtProjekt.WirtProjektdaten.InbetriebnahmeJahr)
+                    Assert.Equal(0.17D, ModPVscout.g_projekt.WirtProjekt.WirtProjektdaten.EinspeiseverguetungManuell)
                     hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
                     Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
 
                     Assert.Equal(200D, l_Analyse.pnlDiagram.Project.Installation.RunningCosts.Repair)
                     Assert.Equal(200D, l_Analyse.pnlDiagram.Project.RunningCosts(2))
+                    ' Jahr 0: -15.000 - 2.850 USt + 10.000 Kredit, wie vor dem Speichern
+                    Assert.Equal(-7850D, l_Analyse.pnlDiagram.Project.NetCashFlow(0))
+                    ' der Kredit behält den Zins seiner Kondition: Annuität 10.000 * 0,05 * 1,05^10 / (1,05^10 - 1)
+                    Assert.Equal(1295.05D, Decimal.Round(l_Analyse.pnlTabelle.Project.CreditPayment(0, 1), 2))
                 End Using
             End Using
         Finally

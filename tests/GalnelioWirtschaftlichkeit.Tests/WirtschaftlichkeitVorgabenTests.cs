@@ -34,7 +34,7 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(7, projekt.WirtFinanzierung.Steuer.Abschreibungsdauer);
             Assert.Equal(0.2499M, projekt.WirtEigenstromnutzung.KostenNetzbezugsstrom);
             Assert.Equal(35M, projekt.WirtEigenstromnutzung.DirektverbrauchsQuote);
-            Assert.Equal(4M, projekt.WirtFinanzierung.KreditListe[0].GetVariante().Nominalzins);
+            Assert.Equal(4M, projekt.WirtFinanzierung.Kredit.Zinssatz);
 
             Project project = projekt.GetDataProject(false);
             Assert.Equal(25, project.LastYear);
@@ -64,8 +64,9 @@ namespace GalnelioWirtschaftlichkeit.Tests
 
             finanzierung.getKredit().setZinssatz(2.5M);
 
-            Assert.Single(finanzierung.KreditListe);
-            Assert.Single(finanzierung.KreditListe[0].KreditKonditionen.VariantenListe);
+            // der feste Kredit steht neben der Kreditliste, die leer bleibt
+            Assert.True(finanzierung.KreditListe == null || finanzierung.KreditListe.Count == 0);
+            Assert.Single(finanzierung.Kredit.KreditKonditionen.VariantenListe);
             Assert.Equal(2.5M, finanzierung.Kredit.Zinssatz);
         }
     }

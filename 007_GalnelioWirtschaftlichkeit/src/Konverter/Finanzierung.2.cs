@@ -8,16 +8,21 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
     public partial class Finanzierung
     {
         /// <summary>
-        /// der erste Kredit der Kreditliste; ohne Kredit wird die Liste mit einem leeren Kredit angelegt
+        /// der feste Kredit der Finanzierung (Betrag und fester Zinssatz), den die Finanzierungsseite lädt
+        /// und speichert und dem das Hauptprogramm bei einer neuen Berechnung den Kreditzins der
+        /// Einstellungen gibt; er steht neben den Krediten der Kreditliste, die die Seite getrennt aus
+        /// ihren Kreditzeilen füllt (ihr Zins kommt aus der gewählten Kondition der Bank)
         /// </summary>
+        private Kredit m_Kredit;
+
+        /// <summary>der feste Kredit der Finanzierung, angelegt beim ersten Zugriff</summary>
         public Kredit getKredit()
         {
-            if (this.KreditListe == null) this.KreditListe = new List<Kredit>();
-            if (this.KreditListe.Count == 0) this.KreditListe.Add(new Kredit());
-            return this.KreditListe[0];
+            if (this.m_Kredit == null) this.m_Kredit = new Kredit();
+            return this.m_Kredit;
         }
 
-        /// <summary>der erste Kredit der Kreditliste (getKredit)</summary>
+        /// <summary>der feste Kredit der Finanzierung (getKredit)</summary>
         public Kredit Kredit
         {
             get { return this.getKredit(); }

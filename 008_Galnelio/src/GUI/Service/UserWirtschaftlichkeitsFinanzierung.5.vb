@@ -52,10 +52,10 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         Else
             m_Projekt.Wirtschaftlichkeit.Verguetung.Laufzeit = CInt(txtVerguetungsdauer.Text)
         End If
-        If txtEigenverbrauch.Text = String.Empty Then
+        If numEigenverbrauch.Text = String.Empty Then
             m_Projekt.Wirtschaftlichkeit.Verguetung.Eigenverbrauchsanteil = 0
         Else
-            m_Projekt.Wirtschaftlichkeit.Verguetung.Eigenverbrauchsanteil = CDec(txtEigenverbrauch.Text)
+            m_Projekt.Wirtschaftlichkeit.Verguetung.Eigenverbrauchsanteil = CDec(numEigenverbrauch.Text)
         End If
         ' SelectedIndex is zero-based while the month is stored as 1 to 12, so the fourth entry
         ' saves 4; with no selection (-1) the month saves as 0.
@@ -68,10 +68,10 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             m_Projekt.Wirtschaftlichkeit.Betriebskosten.Sonstige = CDec(txtSonstigeKosten.Text)
         End If
 
-        If String.IsNullOrEmpty(txtJahr.Text) Then
+        If String.IsNullOrEmpty(cboJahr.Text) Then
             jahr = 0
         Else
-            jahr = CInt(txtJahr.Text)
+            jahr = CInt(cboJahr.Text)
         End If
         ' The check sees the year before it is stored on the project.
         pruefeVerguetungsjahr(jahr)
@@ -79,14 +79,14 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
         m_Projekt.Wirtschaftlichkeit.Finanzierungsart = getFinanzierungsart()
 
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Umsatzsteuerpflichtig = chkUmsatzsteuer.Checked
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Umsatzsteuerpflichtig = chkVorsteuerabzug.Checked
         ' With the box unchecked, the VAT rate already on the project is kept rather than cleared.
-        If chkUmsatzsteuer.Checked Then
-            m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Umsatzsteuersatz = txtUmsatzsteuer.Value
+        If chkVorsteuerabzug.Checked Then
+            m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Umsatzsteuersatz = nudSteuersatz.Value
         End If
         m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Gewerbesteuerpflichtig = chkGewerbesteuer.Checked
         m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Bundesland = CInt(cboBundesland.SelectedValue)
-        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Ertragssteuersatz = txtErtragssteuersatz.Value
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Ertragssteuersatz = nudEinkommensteuer.Value
         m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Sonderabschreibung = chkSonderAfa.Checked
         m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Sonderabschreibungen = txtSonderAfa.Value
 

@@ -135,6 +135,12 @@ Namespace GUI.Service
 
             Me.txtSonstige.Text = CStr(p_Projekt.Wirtschaftlichkeit.Kosten.Sonstige)
 
+            ' SaveMe writes the tariff, its duration and the special-depreciation rate back from these fields, so they
+            ' show what the project holds.
+            Me.txtVerguetungssatz.Text = CStr(p_Projekt.Wirtschaftlichkeit.Verguetung.Verguetungssatz)
+            Me.txtVerguetungsdauer.Text = CStr(p_Projekt.Wirtschaftlichkeit.Verguetung.Laufzeit)
+            Me.txtSonderAfa.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Sonderabschreibungen)
+
             ' Replaces any stored plant type with AufGebaeude on every load, before the feed-in
             ' tariffs are initialised.
             p_Projekt.Wirtschaftlichkeit.Anlage.Anlagentyp = Galnelio.Wirtschaftlichkeit.Konverter.Typ.Anlagentyp.AufGebaeude

@@ -60,10 +60,8 @@ Namespace GUI.Service
                 Me.cboJahr.Items.Add(l_Jahr.ToString())
             Next
             Me.numEigenverbrauch = New Galnelio.Controls.NumericUpDown
-            Me.txtEigenverbrauch = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtVerguetungssatz = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtVerguetungsdauer = New Galnelio.Controls.TextBoxMaskedLanguage
-            Me.txtJahr = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.cboAnlagenart = New Galnelio.Controls.ComboBox
             Me.ctrnumVerguetungJahreStufe1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage
             Me.ctrnumVerguetungCentStufe1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -76,10 +74,8 @@ Namespace GUI.Service
             Zeile(Me.grpInstallation, "Inbetriebnahme Monat", Me.cboMonat)
             Zeile(Me.grpInstallation, "Inbetriebnahme Jahr", Me.cboJahr)
             Zeile(Me.grpInstallation, "Eigenverbrauch (%)", Me.numEigenverbrauch)
-            Zeile(Me.grpInstallation, "Eigenverbrauchsanteil Vergütung (%)", Me.txtEigenverbrauch)
             Zeile(Me.grpInstallation, "Vergütungssatz (EUR/kWh)", Me.txtVerguetungssatz)
             Zeile(Me.grpInstallation, "Vergütungsdauer (Jahre)", Me.txtVerguetungsdauer)
-            Zeile(Me.grpInstallation, "Vergütungsjahr", Me.txtJahr)
             Zeile(Me.grpInstallation, "Anlagenart", Me.cboAnlagenart)
             Zeile(Me.grpInstallation, "Stufe 1 (Jahre)", Me.ctrnumVerguetungJahreStufe1)
             Zeile(Me.grpInstallation, "Stufe 1 (ct/kWh)", Me.ctrnumVerguetungCentStufe1)
@@ -104,8 +100,6 @@ Namespace GUI.Service
 
             ' Steuern
             Me.grpSteuern = Gruppe("Steuern")
-            Me.chkUmsatzsteuer = New Galnelio.Controls.CheckBoxLanguage
-            Me.txtUmsatzsteuer = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.nudSteuersatz = New Galnelio.Controls.NumericUpDown
             Me.chkVorsteuerabzug = New Galnelio.Controls.CheckBoxLanguage
             Me.chkGewerbesteuer = New Galnelio.Controls.CheckBoxLanguage
@@ -119,22 +113,18 @@ Namespace GUI.Service
             Me.nudKoerperschaftsteuer = New Galnelio.Controls.NumericUpDown
             Me.nudSoli = New Galnelio.Controls.NumericUpDown
             Me.txtKirchensteuer = New Galnelio.Controls.TextBoxMaskedLanguage
-            Me.txtErtragssteuersatz = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtSonstigeSteuer = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtUeberschussbeteiligung = New Galnelio.Controls.TextBoxMaskedLanguage
-            Zeile(Me.grpSteuern, "Umsatzsteuerpflichtig", Me.chkUmsatzsteuer)
-            Zeile(Me.grpSteuern, "Umsatzsteuer (%)", Me.txtUmsatzsteuer)
-            Zeile(Me.grpSteuern, "Steuersatz (%)", Me.nudSteuersatz)
-            Zeile(Me.grpSteuern, "Vorsteuerabzug", Me.chkVorsteuerabzug)
+            Zeile(Me.grpSteuern, "Umsatzsteuersatz (%)", Me.nudSteuersatz)
+            Zeile(Me.grpSteuern, "Umsatzsteuerpflichtig, Vorsteuerabzug", Me.chkVorsteuerabzug)
             Zeile(Me.grpSteuern, "Gewerbesteuerpflichtig", Me.chkGewerbesteuer)
             Zeile(Me.grpSteuern, "Hebesatz (%)", Me.nudHebesatz)
             Zeile(Me.grpSteuern, "Bundesland", Me.cboBundesland)
             Zeile(Me.grpSteuern, "Steuerzahler", Me.cboSteuerzahler)
-            Zeile(Me.grpSteuern, "Einkommensteuer (%)", Me.nudEinkommensteuer)
+            Zeile(Me.grpSteuern, "Einkommen-/Ertragsteuer (%)", Me.nudEinkommensteuer)
             Zeile(Me.grpSteuern, "Körperschaftsteuer (%)", Me.nudKoerperschaftsteuer)
             Zeile(Me.grpSteuern, "Solidaritätszuschlag (%)", Me.nudSoli)
             Zeile(Me.grpSteuern, "Kirchensteuer (%)", Me.txtKirchensteuer)
-            Zeile(Me.grpSteuern, "Ertragssteuersatz (%)", Me.txtErtragssteuersatz)
             Zeile(Me.grpSteuern, "Sonstige Steuer (%)", Me.txtSonstigeSteuer)
             Zeile(Me.grpSteuern, "Überschussbeteiligung (%)", Me.txtUeberschussbeteiligung)
 
