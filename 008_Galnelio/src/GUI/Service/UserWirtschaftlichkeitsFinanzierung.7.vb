@@ -135,8 +135,8 @@ Namespace GUI.Service
 
             Me.txtSonstige.Text = CStr(p_Projekt.Wirtschaftlichkeit.Kosten.Sonstige)
 
-            ' SaveMe writes the tariff, its duration and the special-depreciation rate back from these fields, so they
-            ' show what the project holds.
+            ' SaveMe writes the tariff, its duration and the special-depreciation rate back from these fields (and the
+            ' fixed credit's rate from txtFixerZinssatz below), so they show what the project holds.
             Me.txtVerguetungssatz.Text = CStr(p_Projekt.Wirtschaftlichkeit.Verguetung.Verguetungssatz)
             Me.txtVerguetungsdauer.Text = CStr(p_Projekt.Wirtschaftlichkeit.Verguetung.Laufzeit)
             Me.txtSonderAfa.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Sonderabschreibungen)
@@ -180,6 +180,7 @@ Namespace GUI.Service
 
             Me.txtKreditbetrag.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Kredit.Betrag)
             Me.txtKreditsumme.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Kredit.Betrag)
+            Me.txtFixerZinssatz.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Kredit.Zinssatz)
             ' The tax share uses the full loan amount, while the remainder below uses the payout.
             ' With 100000, disagio 2 and rate 19: 19000 here and 98000 * 81 / 100 = 79380 below.
             Me.txtSteueranteil.Text = CStr(m_Projekt.Wirtschaftlichkeit.Finanzierung.Kredit.Betrag * m_Projekt.Wirtschaftlichkeit.Finanzierung.Steuer.Satz / 100D)

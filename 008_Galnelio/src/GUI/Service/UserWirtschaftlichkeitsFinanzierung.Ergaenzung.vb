@@ -69,6 +69,12 @@ Namespace GUI.Service
             Me.ctrnumVerguetungCentStufe2 = New Galnelio.Controls.TextBoxDescValueUnitLanguage
             Me.ctrnumVerguetungJahreStufe3 = New Galnelio.Controls.TextBoxDescValueUnitLanguage
             Me.ctrnumVerguetungCentStufe3 = New Galnelio.Controls.TextBoxDescValueUnitLanguage
+            For Each l_Stufe As Galnelio.Controls.TextBoxDescValueUnitLanguage In New Galnelio.Controls.TextBoxDescValueUnitLanguage() {Me.ctrnumVerguetungJahreStufe1, Me.ctrnumVerguetungJahreStufe2, Me.ctrnumVerguetungJahreStufe3}
+                l_Stufe.UnitText = "Jahre"
+            Next
+            For Each l_Stufe As Galnelio.Controls.TextBoxDescValueUnitLanguage In New Galnelio.Controls.TextBoxDescValueUnitLanguage() {Me.ctrnumVerguetungCentStufe1, Me.ctrnumVerguetungCentStufe2, Me.ctrnumVerguetungCentStufe3}
+                l_Stufe.UnitText = "ct/kWh"
+            Next
             Zeile(Me.grpInstallation, "Anlagenleistung (kWp)", Me.txtLeistung)
             Zeile(Me.grpInstallation, "Spezifischer Ertrag (kWh/kWp)", Me.txtSpezifischerErtrag)
             Zeile(Me.grpInstallation, "Inbetriebnahme Monat", Me.cboMonat)
@@ -77,12 +83,12 @@ Namespace GUI.Service
             Zeile(Me.grpInstallation, "Vergütungssatz (EUR/kWh)", Me.txtVerguetungssatz)
             Zeile(Me.grpInstallation, "Vergütungsdauer (Jahre)", Me.txtVerguetungsdauer)
             Zeile(Me.grpInstallation, "Anlagenart", Me.cboAnlagenart)
-            Zeile(Me.grpInstallation, "Stufe 1 (Jahre)", Me.ctrnumVerguetungJahreStufe1)
-            Zeile(Me.grpInstallation, "Stufe 1 (ct/kWh)", Me.ctrnumVerguetungCentStufe1)
-            Zeile(Me.grpInstallation, "Stufe 2 (Jahre)", Me.ctrnumVerguetungJahreStufe2)
-            Zeile(Me.grpInstallation, "Stufe 2 (ct/kWh)", Me.ctrnumVerguetungCentStufe2)
-            Zeile(Me.grpInstallation, "Stufe 3 (Jahre)", Me.ctrnumVerguetungJahreStufe3)
-            Zeile(Me.grpInstallation, "Stufe 3 (ct/kWh)", Me.ctrnumVerguetungCentStufe3)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 1: Dauer", Me.ctrnumVerguetungJahreStufe1)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 1: Vergütung", Me.ctrnumVerguetungCentStufe1)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 2: Dauer", Me.ctrnumVerguetungJahreStufe2)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 2: Vergütung", Me.ctrnumVerguetungCentStufe2)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 3: Dauer", Me.ctrnumVerguetungJahreStufe3)
+            Zeile(Me.grpInstallation, "Vergütungsstufe 3: Vergütung", Me.ctrnumVerguetungCentStufe3)
 
             ' Kosten: Anschaffung und Investitionssumme sind dieselbe Summe (die pauschalen Investitionskosten),
             ' die sonstigen Kosten lädt die Seite als txtSonstige und speichert sie als txtSonstigeKosten
@@ -192,7 +198,7 @@ Namespace GUI.Service
             AddHandler Me.buKrediteVerwalten.Click, AddressOf Me.buKrediteVerwalten_Click
             AddHandler Me.buNeuKredit.Click, AddressOf Me.buNeuKredit_Click
             Me.PanelKredite = New Galnelio.Controls.Panel
-            Me.PanelKredite.Size = New System.Drawing.Size(560, 90)
+            Me.PanelKredite.Size = New System.Drawing.Size(800, 90)
             Me.PanelKredite.AutoScroll = True
             Me.pnlNebenkosten = Me.PanelKredite
             Me.Panel1 = Me.PanelKredite
