@@ -560,6 +560,14 @@ Partial Public Module ModPVscout
         If func IsNot Nothing Then execute(func, p_Dach)
     End Sub
 
+    ' Written from its callers: the string-wiring page, when shown, asks the main window for its data
+    ' (FrmMain.eventGeneratorDatenHolen); its function gets the project, whose first combination it wires
+    ' on the current roof (InvokeStrangverschaltungSchreibeWerte, ModPVscout.82).
+    Private Sub g_dlgMain_eventGeneratorDatenHolen(ByVal sender As Object, ByVal func As GUI.Auslegung.UserStrangverschaltung.schreibeWerte)
+        If g_projekt Is Nothing Then Exit Sub
+        InvokeStrangverschaltungSchreibeWerte(func, sender, g_projekt)
+    End Sub
+
 #End Region
 
 #Region "Stückliste, Speichern, Datenbanken (PVscout/ModPVscout.9, 46, 58, ModPVscout_Datenbanken)"

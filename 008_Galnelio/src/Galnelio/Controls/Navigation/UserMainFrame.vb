@@ -217,6 +217,7 @@ Partial Public Class UserMainFrame
             ' registered under the screen name of its navigation step ("Strangverschaltung", ModPVscout.buildNavigation), as
             ' the roof drawing is under "FrmDach"; under "UserStrangverschaltung1" the step found no page
             Me.add("AuslegungStrangverschaltung", UserStrangverschaltung1)
+            p_frmMain.addHandlers(UserStrangverschaltung1)
             menuUserStrangverschaltung = New GUI.Auslegung.UserMenuStrangverschaltung()
             ' the string wiring's toolbar stands above its drawing, in the drawing's box, and the main window answers its buttons
             menuUserStrangverschaltung.Dock = DockStyle.Top
