@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Planen > Strangverschaltung für ein Dach mit 20 Modulen zu 400 W, nach der Auslegung (wie X17Test):
 ''' die Seite holt beim Zeigen ihre Daten über das Hauptfenster (FrmMain.eventGeneratorDatenHolen,
-''' ModPVscout) und verschaltet ein noch unverschaltetes Dach mit der Kombination des Projekts.
+''' ModPVscout) und verschaltet ein noch unverschaltetes Dach mit der Kombination des Projekts; ihre Zeichnung liest das Dach ein.
 ''' </summary>
 Public Class C3Test
 
@@ -46,6 +46,11 @@ Public Class C3Test
                 dach.PVModul = modul
                 dach.Ausrichtung_grad = 180
                 dach.DachNeigung_grad = 30
+                dach.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(12000, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(12000, 4000)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 4000))}
                 For i As Integer = 0 To 19
                     Dim x As Single = CSng((i Mod 10) * 1.134)
                     Dim y As Single = CSng((i \ 10) * 1.722)
@@ -84,6 +89,8 @@ Public Class C3Test
                     Dim seite As GUI.Auslegung.UserStrangverschaltung = DirectCast(hauptfenster.AktivesModul, GUI.Auslegung.UserStrangverschaltung)
                     Assert.Same(dach, seite.Roof1.DatenZeichnung)
                     Assert.All(dach.ListePVModule, Sub(m) Assert.True(m.StrangNummerFortlaufend > 0))
+                    ' die Zeichnung der Seite hat das Dach mit seinen 20 Modulen eingelesen
+                    Assert.Equal(20, seite.Roof1.RoofElemente1.ListePVModule.Count)
                 End Using
             Finally
                 feld.SetValue(Nothing, Nothing)

@@ -52,9 +52,14 @@ Namespace GUI.Auslegung
 
                 Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = CType(ModPVscout.getAktuelleDachzeichnung(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 If daten IsNot Nothing Then
-                    Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
                     m_DatenDachzeichung = daten
                     Me.roof_Strangverschaltung.DatenZeichnung = m_DatenDachzeichung
+                    ' the drawing reads the roof in and draws it (as the roof drawing page takes its data,
+                    ' UserDachZeichnung.DatenDachzeichnung); the view is switched once it has its roof, as
+                    ' before it its scale is 0 and DrawCoordinate fails on it
+                    Me.roof_Strangverschaltung.AktualisiereDach(m_DatenDachzeichung)
+                    Me.roof_Strangverschaltung.RoofElemente1.ZeichneDach(m_DatenDachzeichung)
+                    Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
                     ' In this view the modules can be neither edited nor moved; only the wiring
                     ' changes.
                     Me.roof_Strangverschaltung.AllowDachManuellVerarbeiten = False
@@ -111,6 +116,9 @@ Namespace GUI.Auslegung
             Next
 
             Me.roof_Strangverschaltung.DatenZeichnung = m_DatenDachzeichung
+            ' the drawing reads the wired roof in again, so that it shows the new strings
+            Me.roof_Strangverschaltung.AktualisiereDach(m_DatenDachzeichung)
+            Me.roof_Strangverschaltung.RoofElemente1.ZeichneDach(m_DatenDachzeichung)
             Me.roof_Strangverschaltung.Refresh()
 
             ' After wiring, the view always returns to string view, even if cable view was active.
