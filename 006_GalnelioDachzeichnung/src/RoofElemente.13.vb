@@ -119,6 +119,10 @@ Partial Public Class RoofElemente
 
             pvModule.ModulAussparungLinksRechts_cm = pvModulticket.ModulAussparungLinksRechts_cm
 
+            ' the module's string as its data hold it (the sorting by string below reads it; the drawing
+            ' showed a wired roof unwired)
+            pvModule.setStrangverschaltung(pvModulticket.StrangColor, pvModulticket.StrangNummerFortlaufend, pvModulticket.Wechselrichter, pvModulticket.StrangNummerWR, pvModulticket.WRNummer, pvModulticket.StrangVerschaltungFortlaufendeModulnummer, pvModulticket.StrangVerschaltungAuslegungsRichtung, False)
+
             ' Set before AddModul. If AddModul returns False, the loop exits and the remaining
             ' stored modules are not loaded.
             pvModule.Position_mm = New Point(CInt(x_cm), CInt(y_cm))

@@ -57,6 +57,7 @@ Namespace GUI.Auslegung
                     ' the drawing reads the roof in and draws it (as the roof drawing page takes its data,
                     ' UserDachZeichnung.DatenDachzeichnung); the view is switched once it has its roof, as
                     ' before it its scale is 0 and DrawCoordinate fails on it
+                    Me.roof_Strangverschaltung.UpdateModul(m_DatenDachzeichung.PVModul, False)
                     Me.roof_Strangverschaltung.AktualisiereDach(m_DatenDachzeichung)
                     Me.roof_Strangverschaltung.RoofElemente1.ZeichneDach(m_DatenDachzeichung)
                     Me.roof_Strangverschaltung.AktiviereAnsichtStrangverschaltung(Me, EventArgs.Empty)
