@@ -23,8 +23,8 @@ Partial Public Class UserVerbrauch
         If Math.Abs(_lastValueConsumption - Me.tbGesamtverbauchJahr.getValueAsDouble(0)) > 0.01 Then
             'skip if page is not loaded/initialized
             If g_projekt.Anlagen IsNot Nothing AndAlso g_projekt.Anlagen(0) IsNot Nothing AndAlso Not _init Then
-                If ModMsgBox.MsgBox(LanguageSelect.Text(209558), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
-                    resetErgebnisse()
+                If ModMsgBox.MsgBox(Galnelio.Sprache.Sprache.getText(209558), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                    ModPVscout.resetAktuelleKombination()
                 Else
                     'write lastvalue back
                     Me.tbGesamtverbauchJahr.setValue(_lastValueConsumption)
@@ -32,7 +32,7 @@ Partial Public Class UserVerbrauch
             End If
         End If
         ' Runs even when the user declined. The stored value is then the restored one.
-        Me.setChanged(True)
+        ModPVscout.setProjektGeaendert()
         'save lastValue
         _lastValueConsumption = Me.tbGesamtverbauchJahr.getValueAsDouble(0)
     End Sub
@@ -40,16 +40,16 @@ Partial Public Class UserVerbrauch
     Private Sub comboLastprofile_SelectedIndexChanged(p_sender As Object, p_e As System.EventArgs)
         'skip if Profil has not changed or page is not loaded/initialized
         If _lastSelectedLastgangProfil <> comboLastprofile.SelectedIndex AndAlso g_projekt.Anlagen IsNot Nothing AndAlso g_projekt.Anlagen(0) IsNot Nothing AndAlso Not _init Then
-            If ModMsgBox.MsgBox(LanguageSelect.Text(209558), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
-                resetErgebnisse()
+            If ModMsgBox.MsgBox(Galnelio.Sprache.Sprache.getText(209558), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                ModPVscout.resetAktuelleKombination()
             Else
                 RemoveHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastgangJahr_SelectedIndexChanged
                 comboLastprofile.selectItem(_lastSelectedLastgangProfil)
                 AddHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastgangJahr_SelectedIndexChanged
             End If
         End If
-        Me.saveChanges()
-        Me.setChanged(True)
+        Me.SaveMe()
+        ModPVscout.setProjektGeaendert()
         Me.refreshLastgang(comboLastprofile, p_e)
         ' This is stored after any revert, so the next change is compared with the index actually
         ' shown.
@@ -61,43 +61,43 @@ Partial Public Class UserVerbrauch
             ' Assumes Lastgang has at least one entry; an empty array fails on the index 0 access
             ' here. MaxDate is moved to the first entry before MinDate is raised, so the minimum
             ' never exceeds the maximum in between.
-            If Me.dtpLastgang.SelectedDate < CDate(m_Lastgang.Lastgang(0)) Then
-                Me.dtpLastgang.MaxDate = CDate(m_Lastgang.Lastgang(0))
-                Dim date1 As DateTime = Me.dtpLastgang.SelectedDate
+            If Me.dtpLastgangTag.Value < CDate(m_Lastgang.Lastgang(0)) Then
+                Me.dtpLastgangTag.MaxDate = CDate(m_Lastgang.Lastgang(0))
+                Dim date1 As DateTime = Me.dtpLastgangTag.Value
                 date1.Subtract(New TimeSpan(1, 0, 0, 0, 0))
             End If
-            Me.dtpLastgang.MinDate = CDate(m_Lastgang.Lastgang(0))
-            Me.dtpLastgang.MaxDate = CDate(m_Lastgang.Lastgang(m_Lastgang.Lastgang.Length - 1))
+            Me.dtpLastgangTag.MinDate = CDate(m_Lastgang.Lastgang(0))
+            Me.dtpLastgangTag.MaxDate = CDate(m_Lastgang.Lastgang(m_Lastgang.Lastgang.Length - 1))
         End If
-        Me.setChanged(True)
+        ModPVscout.setProjektGeaendert()
         ' Results are reset here without asking, unlike the consumption and profile handlers.
-        resetErgebnisse()
+        ModPVscout.resetAktuelleKombination()
         Me.refreshLastgang(comboLastgangJahr, p_e)
     End Sub
 
     Private Function getSelectedLastgang() As Lastprofil.Lastprofil_Data
         ' An imported curve returns the stored data. Otherwise a standard profile is looked up by
         ' profile and year.
-        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
+        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString).Equals(Me.comboLastgangTyp.SelectedComboBoxItemLanguage) Then
             Return Me.m_Lastgang
         End If
-        If Me.comboLastprofile.SelectedComboBoxItemLanguage Is Nothing Then
+        If Me.comboLastprofile.SelectedItem Is Nothing Then
             Return Nothing
         End If
-        Return Lastprofil.Lastprofil_Data.Find(CType(Me.comboLastprofile.SelectedComboBoxItemLanguage.Key, Lastprofil.Profil), Me.comboLastgangJahr.SelectedComboBoxItemLanguage.GetKey)
+        Return ModPVscout.getLastgangAusDB(CType(Me.comboLastprofile.SelectedItem, Lastprofil.Profil), CStr(Me.comboLastgangJahr.SelectedItem))
     End Function
 
     Private Function getSelectedProfil() As Lastprofil.Profil
-        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString) = Me.comboLastgangTyp.SelectedComboBoxItemLanguage Then
-            If Me.m_Lastgang Is Nothing OrElse Me.m_Lastgang.Info Is Nothing OrElse Me.m_Lastgang.Info.Profiltyp Is Nothing Then
+        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString).Equals(Me.comboLastgangTyp.SelectedComboBoxItemLanguage) Then
+            If Me.m_Lastgang Is Nothing OrElse Me.m_Lastgang.LastprofilBasics Is Nothing OrElse Me.m_Lastgang.LastprofilBasics.Profil Is Nothing Then
                 Return 0
             End If
-            Return Me.m_Lastgang.Info.Profiltyp.Profil
+            Return Me.m_Lastgang.LastprofilBasics.Profil.key
         End If
-        If Me.comboLastprofile.SelectedComboBoxItemLanguage Is Nothing Then
+        If Me.comboLastprofile.SelectedItem Is Nothing Then
             Return 0
         Else
-            Return CType(Me.comboLastprofile.SelectedComboBoxItemLanguage.Key, Lastprofil.Profil)
+            Return CType(Me.comboLastprofile.SelectedItem, Lastprofil.Profil)
         End If
 
     End Function
@@ -108,14 +108,14 @@ Partial Public Class UserVerbrauch
         If result IsNot Nothing AndAlso result.Item3 Then
             'lastgang automatically selected by import
             m_Lastgang = result.Item1
-            Me.lbLastgangDatei.Text = result.Item2
+            Me.tbImportLastprofil.Text = result.Item2
             Me.cbLastgang.Checked = True
         ElseIf result Is Nothing Then
-            Me.ReloadData()
+            Me.ladeVerbrauch()
         End If
 
         LoadProjektHardwareVerbraucher(m_Lastgang)
-        Me.setChanged(True)
+        ModPVscout.setProjektGeaendert()
         Me.cbLastgangVerwenden.Checked = Me.cbLastgang.Checked
         ' While a load curve is used, the total comes from it and is not edited by hand.
         Me.tbGesamtverbauchJahr.ReadOnly = Me.cbLastgang.Checked
@@ -124,7 +124,7 @@ Partial Public Class UserVerbrauch
         ' curve but returns no data.
         If result Is Nothing OrElse (result.Item1 Is Nothing AndAlso result.Item3) Then
             'error
-            ModMsgBox.MsgBox(CType(getMainForm(), Form), LanguageSelect.Text(209620), MsgBoxStyle.Critical, LanguageSelect.Text(209666), 0, 0UI, 0US, 0)
+            ModMsgBox.MsgBox(CType(getMainForm(), Form), Galnelio.Sprache.Sprache.getText(209620), MsgBoxStyle.Critical, Galnelio.Sprache.Sprache.getText(209666), 0, 0UI, 0US, 0)
         End If
     End Sub
 
@@ -178,7 +178,7 @@ Partial Public Class UserVerbrauch
         Me.cbScaleMax.Visible = p_Visible
         ' The license check runs last, so an unlicensed battery option stays hidden whatever
         ' p_Visible is.
-        If Not isAkkuLizenziert() Then
+        If Not ModPVscout.istSpeicherLizenziert() Then
             rbNoAkku.Visible = False
             rbWithAkku.Visible = False
         End If

@@ -6,6 +6,9 @@ Partial Public Class UserVerbrauch
     Private Sub ladeVerbrauch()
         If ModPVscout.g_projekt Is Nothing Then Return
         Me.tbGesamtverbauchJahr.setValue(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+        ' the value loaded is the last one (UserVerbrauch.4), so leaving the field without an edit
+        ' asks nothing and a declined change goes back to it
+        Me._lastValueConsumption = Me.tbGesamtverbauchJahr.getValueAsDouble(0)
         Me.cbAkkuBeachten.Checked = ModPVscout.g_projekt.Verbrauch_Akku_Beachten
         zeigeLastgang()
     End Sub
@@ -74,8 +77,11 @@ Partial Public Class UserVerbrauch
     ' Written from its callers (ladeVerbrauch): the chart shows the project's current load profile
     ' over the year (getAktuellenLastgang); without one it stays as it is.
     Private Sub zeigeLastgang()
-        Dim l_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data = ModPVscout.getAktuellenLastgang(False)
-        If l_Lastgang Is Nothing Then Return
+        zeigeLastgang(ModPVscout.getAktuellenLastgang(False))
+    End Sub
+
+    Private Sub zeigeLastgang(ByVal l_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+        If l_Lastgang Is Nothing OrElse l_Lastgang.Werte Is Nothing Then Return
         Dim l_Zeitpunkte As DateTime() = l_Lastgang.Werte.Select(Function(w) w.Zeitpunkt).ToArray()
         fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Lastgang.Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), True)
     End Sub
@@ -94,6 +100,33 @@ Partial Public Class UserVerbrauch
     ' Written from its callers (UserVerbrauch.3, initFarben): the controls lying directly on p_Ctrl.
     Private Function SubControls(ByVal p_Ctrl As System.Windows.Forms.Control) As System.Windows.Forms.Control.ControlCollection
         Return p_Ctrl.Controls
+    End Function
+
+    ' Written from its callers (UserVerbrauch.4: after the profile or the year of the standard
+    ' profile changed): the chart shows the load curve now chosen (getSelectedLastgang).
+    Private Sub refreshLastgang(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+        zeigeLastgang(getSelectedLastgang())
+    End Sub
+
+    ' Written from its caller (buDurchsuchenImport_Click, after a load curve was imported): the
+    ' imported curve becomes the project's load profile (Projekt.Lastprofil, which
+    ' getAktuellenLastgang reads); without one the project keeps its own.
+    Private Sub LoadProjektHardwareVerbraucher(ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+        If p_Lastgang Is Nothing Then Return
+        ModPVscout.g_projekt.Lastprofil = p_Lastgang
+    End Sub
+
+    ' Written from its caller (setVisibilityLastgangUndAkku, which nothing calls): the storage
+    ' option is shown unless hidden; no style or setting of this version hides it (the licence is
+    ' asked there separately, istSpeicherLizenziert).
+    Private Function isAkkuAusgeblendet() As Boolean
+        Return False
+    End Function
+
+    ' Written from its caller (setVisibilityLastgangUndAkku): the program runs in German, asked as
+    ' getHandbuchPfadMitDateiNameSprachabhaengig asks it.
+    Private Function isGermanLanguage() As Boolean
+        Return System.Windows.Forms.Application.CurrentCulture.TwoLetterISOLanguageName = "de"
     End Function
 
 End Class

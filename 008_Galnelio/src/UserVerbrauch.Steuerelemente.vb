@@ -19,6 +19,17 @@ Partial Public Class UserVerbrauch
         Me.uctrlVerbrauch_Jahr = New Galnelio.Controls.NumericUpDown() With {.Name = "uctrlVerbrauch_Jahr", .Minimum = 2013, .Maximum = 2017, .Value = 2017, .Location = New System.Drawing.Point(300, 20)}
         Me.btnHelp_Vorlage_Lastgang = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnHelp_Vorlage_Lastgang", .Location = New System.Drawing.Point(430, 20)}
         AddHandler Me.btnHelp_Vorlage_Lastgang.Click, AddressOf btnHelp_Vorlage_Lastgang_Click
+        ' a change of the yearly consumption asks whether the results are reset (UserVerbrauch.4,
+        ' tbGesamtverbauchJahr_LostFocus) ...
+        AddHandler Me.tbGesamtverbauchJahr.LostFocus, AddressOf tbGesamtverbauchJahr_LostFocus
+        ' ... and a measured load curve is imported through the search button, its file shown beside
+        ' it and the curve marked as used (buDurchsuchenImport_Click)
+        Me.tbImportLastprofil = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tbImportLastprofil", .Location = New System.Drawing.Point(20, 460)}
+        Me.buDurchsuchenImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDurchsuchenImport", .Location = New System.Drawing.Point(300, 460)}
+        Me.cbLastgang = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbLastgang", .Location = New System.Drawing.Point(430, 460)}
+        Me.cbLastgangVerwenden = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "cbLastgangVerwenden", .Location = New System.Drawing.Point(430, 60)}
+        AddHandler Me.buDurchsuchenImport.Click, AddressOf buDurchsuchenImport_Click
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbImportLastprofil, Me.buDurchsuchenImport, Me.cbLastgang, Me.cbLastgangVerwenden})
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbGesamtverbauchJahr, Me.cbAkkuBeachten, Me.uctrlVerbrauch_Jahr, Me.btnHelp_Vorlage_Lastgang, Me.panDiagrammLastgang})
         ' the consumption chart in the chart area, under its heading (initalizeUltraChart)
         initalizeUltraChart()
@@ -26,5 +37,17 @@ Partial Public Class UserVerbrauch
 
     ''' <summary>Die Überschrift über dem Verbrauchsdiagramm (initalizeUltraChart).</summary>
     Friend WithEvents LabelUeberschrift As Galnelio.Controls.Label
+
+    ''' <summary>
+    ''' Die Steuerelemente, die UserVerbrauch.4 liest und setzt und kein Designer-Teil deklariert: ob
+    ''' der importierte Lastgang verwendet wird (zweimal), und die, deren Sichtbarkeit
+    ''' setVisibilityLastgangUndAkku schaltet (das nichts aufruft; sie bleiben ungesetzt).
+    ''' </summary>
+    Friend WithEvents cbLastgang As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents cbLastgangVerwenden As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents Label6 As Galnelio.Controls.LabelLanguage
+    Friend WithEvents rbNoAkku As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents rbWithAkku As Galnelio.Controls.RadioButton.RadioButtonLanguage
+    Friend WithEvents cbScaleMax As Galnelio.Controls.CheckBoxLanguage
 
 End Class
