@@ -1,4 +1,4 @@
-Imports Galnelio.Controls.Navigation
+﻿Imports Galnelio.Controls.Navigation
 
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
@@ -323,6 +323,11 @@ Partial Public Class FrmMain
         Me.navRegisterkarten.Enabled = p_aktiv
         Me.navUserSubNavContainer.Enabled = p_aktiv
         Me.navUserMainFrameUserContainer.Enabled = p_aktiv
+        ' Die Kartenreihe markiert ihre erste Karte schon beim Anlegen (addRegisterkarte), ohne sie der
+        ' Unternavigation zu geben: mit dem ersten Projekt (Datei > Neu, Öffnen) geht sie dorthin wie ein Klick.
+        If p_aktiv AndAlso Me.navUserSubNavContainer.SelectedGroup Is Nothing Then
+            Me.ZeigeBereichVonRegisterkarteAus(Me.navUserSubNavContainer, Me.navRegisterkarten.SelectedID, False)
+        End If
         Me.aktualisiereMenue()
     End Sub
 
