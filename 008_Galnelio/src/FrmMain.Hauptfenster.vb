@@ -1,4 +1,4 @@
-Imports Galnelio.Controls.Navigation
+﻿Imports Galnelio.Controls.Navigation
 
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
@@ -251,6 +251,7 @@ Partial Public Class FrmMain
         ' der Inhaltsbereich füllt den Rest.
         Me.panContentDummy = New Galnelio.Controls.Panel()
         Me.panContentDummy.Dock = DockStyle.Fill
+        AddHandler Me.panContentDummy.SizeChanged, AddressOf panContentDummy_SizeChanged
         Me.panContentDummy.Controls.Add(Me.navUserMainFrameUserContainer)
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
@@ -323,6 +324,11 @@ Partial Public Class FrmMain
         Me.navRegisterkarten.Enabled = p_aktiv
         Me.navUserSubNavContainer.Enabled = p_aktiv
         Me.navUserMainFrameUserContainer.Enabled = p_aktiv
+        ' Die Kartenreihe markiert ihre erste Karte schon beim Anlegen (addRegisterkarte), ohne sie der
+        ' Unternavigation zu geben: mit dem ersten Projekt (Datei > Neu, Öffnen) geht sie dorthin wie ein Klick.
+        If p_aktiv AndAlso Me.navUserSubNavContainer.SelectedGroup Is Nothing Then
+            Me.ZeigeBereichVonRegisterkarteAus(Me.navUserSubNavContainer, Me.navRegisterkarten.SelectedID, False)
+        End If
         Me.aktualisiereMenue()
     End Sub
 
@@ -431,6 +437,20 @@ Partial Public Class FrmMain
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
     Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)
         Me.panPicScroller.Visible = p_visible
+    End Sub
+
+    ''' <summary>
+    ''' Wird das Fenster größer oder kleiner, setzt die Unternavigation ihre Größe samt der gezeigten Gruppe neu
+    ''' (setSize); sonst blieb deren Band und die Beschriftung ihrer Schritte bei der alten Breite stehen.
+    ''' </summary>
+    Private Sub panContentDummy_SizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.navUserSubNavContainer.SelectedGroup Is Nothing Then Return
+        Me.navUserSubNavContainer.setSize(Me.navUserSubNavContainer.Size)
+        ' setSize zeichnet die Schritte der ersten Ebene neu; die Unterschritte des gewählten (Dachmaße) ebenso
+        If Me.navUserSubNavContainer.SelectedItem Is Nothing Then Return
+        For Each unterschritt As UserSubNavItem In Me.navUserSubNavContainer.SelectedItem.UserSubNavItems
+            unterschritt.doUpdate()
+        Next
     End Sub
 
 
