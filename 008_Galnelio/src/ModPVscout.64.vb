@@ -66,7 +66,9 @@ Partial Module ModPVscout
         navigationsItemListe.Add(MenuePunkt.WirtschaftlichkeitUndFinanzierung, New FirmenEinstellungen.NavigationsItem("Szenarienvergleich", "WirtschaftlichkeitUebersicht", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeitsanalyse, New FirmenEinstellungen.NavigationsItem("Infoblatt", "WirtschaftlichkeitErgebnis", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.Report, New FirmenEinstellungen.NavigationsItem("Report", "rpt_reportDruckAktuellesProjekt", False, "", ""))
-        navigationsItemListe.Add(MenuePunkt.Ausdruck, New FirmenEinstellungen.NavigationsItem("", "", False, "rpt_reportDruckAktuellesProjekt", ""))
+        ' The print step names the print choice page as the location step names its page (UserPraesentation without
+        ' "User", UserMainFrame.setAktive); blank, it opened nothing. Its caption is a hidden string and stays empty.
+        navigationsItemListe.Add(MenuePunkt.Ausdruck, New FirmenEinstellungen.NavigationsItem("", "Praesentation", False, "rpt_reportDruckAktuellesProjekt", ""))
         navigationsItemListe.Add(MenuePunkt.Tools, New FirmenEinstellungen.NavigationsItem("Verwalten", "FirmenEinstellungen", False, "", ""))
         navigationsItemListe.Add(MenuePunkt.Schnellauslegung, New FirmenEinstellungen.NavigationsItem("", "", False, "FirmenEinstellungen", ""))
 

@@ -197,5 +197,272 @@ Namespace GUI.Report
         ' Der Bereich der Gebäudedetails der mehrseitigen Präsentation (Teil 4).
         Friend WithEvents nodeGebaeudedetails As New Galnelio.Controls.Panel
 
+        ''' <summary>
+        ''' Legt die Steuerelemente der Seite an (kein Designer-Teil tat es, setAktiv und das Laden liefen auf Nothing):
+        ''' jedes deklarierte in seiner schlichtesten Form; sichtbar stehen die Ausdruckseiten der Bereiche Auslegung,
+        ''' Dachzeichnung, Stückliste und Wirtschaftlichkeit mit ihren Handlern und die drei Druckknöpfe.
+        ''' </summary>
+        Private Sub InitializeComponent()
+            Me.Panel1 = New Galnelio.Controls.PanelWithPictureBox()
+            Me.btnBuildAngebotsAusdruck = New Galnelio.Controls.ButtonLanguage()
+            Me.btnHelp_Export_Ertrag_ALVAVEL = New Galnelio.Controls.ButtonLanguage()
+            Me.buAngebotstext = New Galnelio.Controls.ButtonLanguage()
+            Me.buDachNotiz = New Galnelio.Controls.ButtonLanguage()
+            Me.buEigeneAusdruckseite = New Galnelio.Controls.ButtonLanguage()
+            Me.buErweiterungen = New Galnelio.Controls.ButtonLanguage()
+            Me.buPrint = New Galnelio.Controls.ButtonLanguage()
+            Me.buPrintPreview = New Galnelio.Controls.ButtonLanguage()
+            Me.buPrintToPdf = New Galnelio.Controls.ButtonLanguage()
+            Me.buShowHideOptionaleAusdrucke = New Galnelio.Controls.ButtonLanguage()
+            Me.buZeitschritteExport = New Galnelio.Controls.ButtonLanguage()
+            Me.cbACAnschlussplan = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbAkkuDiagramme = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbAngebot = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbAngebotstext = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbAntragBundesnetzagentur = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbAuslegungInfo = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbBallastberechnung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDCSchaltPlan = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachNotizen = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungALUGrid = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungAbheben = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungBemassung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungBemassungAussen = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungBemassungInnen = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungBemassungKettenmass = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungFixZ = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungGestellsystem = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungInfobloecke = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungObrotorAbheben = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungPVGenerator = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungVerschattung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbDachzeichnungZenlalioInfo = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbEEGundNSRUEberpruefung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbEigeneSeiten = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbElektronischeInformationen = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbElektronischesDiagramm = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbEndrechnung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbErtragsminderung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbIPadProjektdatenUebersicht = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbLastberechnung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbPreisliste = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbProjektUebersicht = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStatik = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStrangverschaltung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStueckliste = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStuecklisteAngebotsschreiben = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStuecklisteMaterialliste = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbStuecklisteMateriallisteMitPreise = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbTestausdruck = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbVerschattung = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWetterdaten = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeit = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeitDiagramme = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeitEingabeprotokoll = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeitErfolgsplan = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeitFinanzplan = New Galnelio.Controls.CheckBoxLanguage()
+            Me.cbWirtschaftlichkeitLiqiditaetsplan = New Galnelio.Controls.CheckBoxLanguage()
+            Me.comboAuswahl = New Galnelio.Controls.ComboBoxLanguage()
+            Me.comboDatum = New Galnelio.Controls.ComboBoxLanguage()
+            Me.comboExportErtragJahrAnzahl = New Galnelio.Controls.ComboBox()
+            Me.comboExportErtragJahrStart = New Galnelio.Controls.ComboBox()
+            Me.drpDachzeichnungPVGeneratorFarbe = New Galnelio.Controls.ComboBox()
+            Me.grpAuslegung = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpOptionale = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpPVGenerator = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpPraesentation = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpStueckliste = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpWeitereAusdrucke = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpWirtschaftlichkeit = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpZeichnungen = New Galnelio.Controls.GroupBoxLanguage()
+            Me.grpZusammenfassung = New Galnelio.Controls.GroupBoxLanguage()
+            Me.labAuswahlTitel = New Galnelio.Controls.LabelLanguage()
+            Me.labDatum = New Galnelio.Controls.LabelLanguage()
+            Me.lblDachzeichnungPVGeneratorFarbe = New Galnelio.Controls.LabelLanguage()
+            Me.lblDatumstyp = New Galnelio.Controls.LabelLanguage()
+            Me.lblStatus = New Galnelio.Controls.LabelLanguage()
+            Me.m_grWeitereSeiten = New Galnelio.Controls.CheckBoxLanguage()
+            Me.m_lblACAnschlussplan = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblALUGrid = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblAkkuDiagramme = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblAmortisationsdiagramm = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblAntragBundesnetzagentur = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblAuslegungsdatenuebersicht = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblAussenabmessungen = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblBemassungAussen = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblBemassungInnen = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblEigeneSeiten = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblEingabeprotokoll = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblElektronischeInformationen = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblElektronischesDiagramm = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblErfolgsrechnung = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblErtragsminderung = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblFinanzplan = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblFixZ = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblGestellsystem = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblIPadDatenUebersicht = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblInfobloecke = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblKettenmass = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblLiquiditaetsplan = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblMaterialliste = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblNSRUEberpruefung = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblPVGenerator = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblSchaltPlan = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblStrangverschaltung = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblVerschattung = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblWeitereSeiten = New Galnelio.Controls.LabelLanguage()
+            Me.m_lblZusammenfassung = New Galnelio.Controls.LabelLanguage()
+            Me.nudACAnschlussplan = New Galnelio.Controls.NumericUpDown()
+            Me.nudAuslegungInfo = New Galnelio.Controls.NumericUpDown()
+            Me.nudDCSchaltPlan = New Galnelio.Controls.NumericUpDown()
+            Me.nudDachzeichnungStrangverschaltung = New Galnelio.Controls.NumericUpDown()
+            Me.nudElDiagramm = New Galnelio.Controls.NumericUpDown()
+            Me.nudElektronischeInformation = New Galnelio.Controls.NumericUpDown()
+            Me.nudIPadProjektdaten = New Galnelio.Controls.NumericUpDown()
+            Me.nudProjektuebersicht = New Galnelio.Controls.NumericUpDown()
+            Me.nudeDachzeichnungGestellsystem = New Galnelio.Controls.NumericUpDown()
+            Me.nudeDachzeichnungPVGenerator = New Galnelio.Controls.NumericUpDown()
+            Me.numACAnschlussplan = New Galnelio.Controls.NumericUpDown()
+            Me.numAkkuDiagramme = New Galnelio.Controls.NumericUpDown()
+            Me.numAntragBundesnetzagentur = New Galnelio.Controls.NumericUpDown()
+            Me.numAuslegungInfo = New Galnelio.Controls.NumericUpDown()
+            Me.numDCSchaltPlan = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungALUGrid = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungBemassung = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungBemassungAussen = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungBemassungInnen = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungBemassungKettenmass = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungFixZ = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungGestellsystem = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungInfobloecke = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungPVGenerator = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungVerschattung = New Galnelio.Controls.NumericUpDown()
+            Me.numDachzeichnungZenlalioInfo = New Galnelio.Controls.NumericUpDown()
+            Me.numEEGundNSRUEberpruefung = New Galnelio.Controls.NumericUpDown()
+            Me.numEigeneSeiten = New Galnelio.Controls.NumericUpDown()
+            Me.numElektronischeInformationen = New Galnelio.Controls.NumericUpDown()
+            Me.numElektronischesDiagramm = New Galnelio.Controls.NumericUpDown()
+            Me.numErtragsminderung = New Galnelio.Controls.NumericUpDown()
+            Me.numIPadProjektdatenUebersicht = New Galnelio.Controls.NumericUpDown()
+            Me.numProjektUebersicht = New Galnelio.Controls.NumericUpDown()
+            Me.numStrangverschaltung = New Galnelio.Controls.NumericUpDown()
+            Me.numStuecklisteMaterialliste = New Galnelio.Controls.NumericUpDown()
+            Me.numStuecklisteMateriallisteMitPreise = New Galnelio.Controls.NumericUpDown()
+            Me.numWirtschaftlichkeitDiagramme = New Galnelio.Controls.NumericUpDown()
+            Me.numWirtschaftlichkeitEingabeprotokoll = New Galnelio.Controls.NumericUpDown()
+            Me.numWirtschaftlichkeitErfolgsplan = New Galnelio.Controls.NumericUpDown()
+            Me.numWirtschaftlichkeitFinanzplan = New Galnelio.Controls.NumericUpDown()
+            Me.numWirtschaftlichkeitLiqiditaetsplan = New Galnelio.Controls.NumericUpDown()
+            Me.picDachzeichnungPVGeneratorFarbe = New Galnelio.Controls.PictureBox()
+            Me.pnlAusdruckeOptional = New Galnelio.Controls.Panel()
+            Me.pnlDachzeichnungPVGenerator = New Galnelio.Controls.Panel()
+            Me.pnlDatumstyp = New Galnelio.Controls.Panel()
+            Me.pnlDetailBereich = New Galnelio.Controls.Panel()
+            Me.pnlDruckAktionen = New Galnelio.Controls.Panel()
+            Me.pnlExemplare = New Galnelio.Controls.Panel()
+            Me.pnlOptionaleAusdrucke = New Galnelio.Controls.Panel()
+            Me.pnlVersand = New Galnelio.Controls.Panel()
+            Me.pnlVorschau = New Galnelio.Controls.Panel()
+            Me.tabUserAufGrundriss = New Galnelio.Controls.Panel()
+
+            ' Die Auswahlkästchen, unter deren Namen das Laden (schreibeWerteAufGui) die gespeicherte Auswahl setzt, sind
+            ' dieselben wie die, deren Handler (.7-.9) die Auswahl melden: je Ausdruckseite ein Kästchen.
+            Me.m_grZusammenfassung = Me.cbProjektUebersicht
+            Me.m_grDruckeIPadDatenUebersicht = Me.cbIPadProjektdatenUebersicht
+            Me.m_grAuslegungsdatenuebersicht = Me.cbAuslegungInfo
+            Me.m_GrDachzeichnungStrngvrschltg = Me.cbStrangverschaltung
+            Me.m_grSchaltPlan = Me.cbDCSchaltPlan
+            Me.m_grACAnschlussplan = Me.cbACAnschlussplan
+            Me.m_grElektronischeInformationen = Me.cbElektronischeInformationen
+            Me.m_grElektronischesDiagramm = Me.cbElektronischesDiagramm
+            Me.m_GrDachzeichnungPVGenerator = Me.cbDachzeichnungPVGenerator
+            Me.m_GrDachzeichnungBmsGestell = Me.cbDachzeichnungGestellsystem
+            Me.m_GrDachzeichnungVbs = Me.cbDachzeichnungVerschattung
+            Me.m_grInfoblock = Me.cbDachzeichnungInfobloecke
+            Me.m_GrDachzeichnungBemassungInnen = Me.cbDachzeichnungBemassungInnen
+            Me.m_GrDachzeichnungBemassung = Me.cbDachzeichnungBemassungAussen
+            Me.m_GrBmsstGestellMitAnschlusselementen = Me.cbDachzeichnungBemassung
+            Me.m_GrBmsstGestell = Me.cbDachzeichnungBemassungKettenmass
+            Me.m_grALUGrid = Me.cbDachzeichnungALUGrid
+            Me.m_GrFixZ = Me.cbDachzeichnungFixZ
+            Me.m_grObrotorAbheben = Me.cbDachzeichnungObrotorAbheben
+            Me.m_grAbheben = Me.cbDachzeichnungAbheben
+            Me.m_grStuecklisteMaterialliste = Me.cbStuecklisteMaterialliste
+            Me.m_grStuecklisteMitPreise = Me.cbStuecklisteMateriallisteMitPreise
+            Me.m_GrWirtschaftlichkeitEingabeprotokoll = Me.cbWirtschaftlichkeitEingabeprotokoll
+            Me.m_GrWirtschaftlichkeitFinnzplan = Me.cbWirtschaftlichkeitFinanzplan
+            Me.m_GrWirtschaftlichkeitLiquiditaetsplan = Me.cbWirtschaftlichkeitLiqiditaetsplan
+            Me.m_GrWirtschaftlichkeitErfolgsrechnung = Me.cbWirtschaftlichkeitErfolgsplan
+            Me.m_GrWirtschaftlichkeitAmortisationsdiagramm = Me.cbWirtschaftlichkeitDiagramme
+            Me.m_ErtragsminderungstabelleTrafo = Me.cbErtragsminderung
+            Me.m_grAntragBundesnetzagentur = Me.cbAntragBundesnetzagentur
+            Me.m_grEigeneSeiten = Me.cbEigeneSeiten
+            Me.m_grAkkuDiagramme = Me.cbAkkuDiagramme
+            Me.m_grNSRUEberpruefung = Me.cbEEGundNSRUEberpruefung
+            ' Die Seite: oben die Druckknöpfe, darunter die Auswahl der Ausdruckseiten, je Bereich ein Rahmen mit seinen
+            ' Kästchen (gezählt werden die Kästchen in den Rahmen auf panelAuswahl, getAnzahlCheckedCheckboxen).
+            Me.SuspendLayout()
+            Me.panelAuswahl.Dock = DockStyle.Fill
+            Me.panelAuswahl.AutoScroll = True
+            Me.pnlDruckAktionen.Dock = DockStyle.Top
+            Me.pnlDruckAktionen.Height = 40
+            Me.legeBereichAn(Me.grpAuslegung, "grpAuslegung", "Auslegung", 10, 121)
+            Me.legeAuswahlAn(Me.grpAuslegung, Me.cbAuslegungInfo, "cbAuslegungInfo", "Auslegung", 20, AddressOf cbAuslegungInfo_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpAuslegung, Me.cbStrangverschaltung, "cbStrangverschaltung", "Dachzeichnung Strangverschaltung", 44, AddressOf cbStrangverschaltung_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpAuslegung, Me.cbDCSchaltPlan, "cbDCSchaltPlan", "DC-Schaltplan", 68, AddressOf cbDCSchaltPlan_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpAuslegung, Me.cbACAnschlussplan, "cbACAnschlussplan", "AC-Anschlussplan", 92, AddressOf cbACAnschlussplan_CheckedChanged)
+            Me.legeBereichAn(Me.grpPVGenerator, "grpPVGenerator", "Dachzeichnung", 141, 121)
+            Me.legeAuswahlAn(Me.grpPVGenerator, Me.cbDachzeichnungPVGenerator, "cbDachzeichnungPVGenerator", "PV-Generator", 20, AddressOf cbDruckeDachzeichnungPVGenerator_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpPVGenerator, Me.cbDachzeichnungGestellsystem, "cbDachzeichnungGestellsystem", "Gestellsystem", 44, AddressOf cbDachzeichnungGestellsystem_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpPVGenerator, Me.cbDachzeichnungVerschattung, "cbDachzeichnungVerschattung", "Verschattung", 68, AddressOf cbDachzeichnungVerschattung_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpPVGenerator, Me.cbDachzeichnungInfobloecke, "cbDachzeichnungInfobloecke", "Infoblöcke", 92, AddressOf cbDachzeichnungInfobloecke_CheckedChanged)
+            Me.legeBereichAn(Me.grpStueckliste, "grpStueckliste", "Stückliste", 272, 73)
+            Me.legeAuswahlAn(Me.grpStueckliste, Me.cbStuecklisteMaterialliste, "cbStuecklisteMaterialliste", "Materialliste", 20, AddressOf cbStuecklisteMaterialliste_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpStueckliste, Me.cbStuecklisteMateriallisteMitPreise, "cbStuecklisteMateriallisteMitPreise", "Materialliste mit Preisen", 44, AddressOf cbStuecklisteMateriallisteMitPreise_CheckedChanged)
+            Me.legeBereichAn(Me.grpWirtschaftlichkeit, "grpWirtschaftlichkeit", "Wirtschaftlichkeit", 355, 145)
+            Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitEingabeprotokoll, "cbWirtschaftlichkeitEingabeprotokoll", "Eingabeprotokoll", 20, AddressOf cbWirtschaftlichkeitEingabeprotokoll_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitFinanzplan, "cbWirtschaftlichkeitFinanzplan", "Finanzplan", 44, AddressOf cbWirtschaftlichkeitFinanzplan_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitLiqiditaetsplan, "cbWirtschaftlichkeitLiqiditaetsplan", "Liquiditätsplan", 68, AddressOf cbWirtschaftlichkeitLiqiditaetsplan_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitErfolgsplan, "cbWirtschaftlichkeitErfolgsplan", "Erfolgsplan", 92, AddressOf cbWirtschaftlichkeitErfolgsplan_CheckedChanged)
+            Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitDiagramme, "cbWirtschaftlichkeitDiagramme", "Diagramme", 116, AddressOf cbWirtschaftlichkeitDiagramme_CheckedChanged)
+            Me.buPrintPreview.Name = "buPrintPreview"
+            Me.buPrintPreview.TextKey = "Vorschau"
+            Me.buPrintPreview.SetBounds(10, 8, 120, 26)
+            AddHandler Me.buPrintPreview.Click, AddressOf buPrintPreview_Click
+            Me.pnlDruckAktionen.Controls.Add(Me.buPrintPreview)
+            Me.buPrint.Name = "buPrint"
+            Me.buPrint.TextKey = "Drucken"
+            Me.buPrint.SetBounds(140, 8, 120, 26)
+            AddHandler Me.buPrint.Click, AddressOf buPrint_Click
+            Me.pnlDruckAktionen.Controls.Add(Me.buPrint)
+            Me.buPrintToPdf.Name = "buPrintToPdf"
+            Me.buPrintToPdf.TextKey = "PDF"
+            Me.buPrintToPdf.SetBounds(270, 8, 120, 26)
+            AddHandler Me.buPrintToPdf.Click, AddressOf buPrintToPdf_Click
+            Me.pnlDruckAktionen.Controls.Add(Me.buPrintToPdf)
+            Me.Controls.Add(Me.panelAuswahl)
+            Me.Controls.Add(Me.pnlDruckAktionen)
+            Me.ResumeLayout(False)
+        End Sub
+
+        ''' <summary>Ein Rahmen eines Bereichs auf panelAuswahl.</summary>
+        Private Sub legeBereichAn(ByVal p_grp As Galnelio.Controls.GroupBoxLanguage, ByVal p_name As String, ByVal p_text As String, ByVal p_y As Integer, ByVal p_hoehe As Integer)
+            p_grp.Name = p_name
+            p_grp.TextKey = p_text
+            p_grp.SetBounds(10, p_y, 320, p_hoehe)
+            Me.panelAuswahl.Controls.Add(p_grp)
+        End Sub
+
+        ''' <summary>Ein Auswahlkästchen im Rahmen: sein Handler meldet die Auswahl, checkBoxen_CheckedChanged zählt neu.</summary>
+        Private Sub legeAuswahlAn(ByVal p_grp As Galnelio.Controls.GroupBoxLanguage, ByVal p_cb As Galnelio.Controls.CheckBoxLanguage, ByVal p_name As String, ByVal p_text As String, ByVal p_y As Integer, ByVal p_handler As EventHandler)
+            p_cb.Name = p_name
+            p_cb.Text = p_text
+            p_cb.SetBounds(10, p_y, 300, 22)
+            AddHandler p_cb.CheckedChanged, p_handler
+            AddHandler p_cb.CheckedChanged, AddressOf checkBoxen_CheckedChanged
+            p_grp.Controls.Add(p_cb)
+        End Sub
+
     End Class
 End Namespace
