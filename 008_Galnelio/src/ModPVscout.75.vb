@@ -609,6 +609,10 @@ Module ModPVscout
         Add_testGeneratorInfo(p_frmMain, New FrmMain.testGeneratorInfoEventHandler(AddressOf g_dlgMain_testGeneratorInfo))
         Add_testeAuslegung(p_frmMain, New FrmMain.testeAuslegungEventHandler(AddressOf g_dlgMain_testeAuslegung))
         Add_eventDruckAuswahlChanged(p_frmMain, New FrmMain.eventDruckAuswahlChangedEventHandler(AddressOf g_dlgMain_eventDruckAuswahlChanged))
+        ' the print choice page's preview and print buttons and its date type reach the project print (ModPVscout.58) as its
+        ' page choice does; the two were attached by nobody, so Vorschau and Drucken did nothing
+        Add_eventStarteProjektAusdruck(p_frmMain, New FrmMain.eventStarteProjektAusdruckEventHandler(AddressOf g_dlgMain_eventStartProjektAusdruck))
+        Add_eventDatumsTypFuerAusdruckeChanged(p_frmMain, New FrmMain.eventDatumsTypFuerAusdruckeChangedEventHandler(AddressOf g_dlgMain_DatumsTypFuerAusdruckeChanged))
         Add_eventStarteSchnellauslegungsAusdruck(p_frmMain, New FrmMain.eventStarteSchnellauslegungsAusdruckEventHandler(AddressOf g_dlgMain_eventStarteSchnellauslegungsAusdruck))
         Add_eventSetMulitpageAnzahl(p_frmMain, New FrmMain.eventSetMulitpageAnzahlEventHandler(AddressOf g_dlgMain_eventSetMulitpageAnzahl))
         Add_eventStarteAngebotstext(p_frmMain, New FrmMain.eventStarteAngebotstextEventHandler(AddressOf g_dlgMain_eventStarteAngebotstext))
