@@ -14,9 +14,10 @@ Public Class C6Test
 
     ''' <summary>
     ''' Auf der Seite Dachzeichnung PV-Generator, Auslegung, Materialliste und Finanzplan angekreuzt: die
-    ''' Druckknöpfe werden frei, das Projekt hat die vier Teile gewählt, und der Ausdruck, den der PDF-Knopf
-    ''' anstößt (praesentationSeitenErzeugen, hier ohne Speichern-Dialog), hat 1 + 1 + 1 + 2 = 5 Seiten.
-    ''' Ohne Steuerelemente lief setAktiv auf Nothing, und kein Kästchen meldete etwas.
+    ''' Druckknöpfe werden frei, das Projekt hat die vier Teile gewählt, und der Ausdruck mit den Anzahlen, die
+    ''' der PDF-Knopf übergibt (praesentationSeitenErzeugen, hier ohne Speichern-Dialog), hat 1 + 1 + 1 + 2 = 5
+    ''' Seiten. Ohne Steuerelemente lief setAktiv auf Nothing; ohne Anzahlfelder gab der Knopf keine Anzahlen
+    ''' (Nothing), und der Druck brach an der ersten Seite ab.
     ''' </summary>
     <Fact>
     Public Sub VierTeileAufDerSeiteGewaehlt_PdfMitFuenfSeiten()
@@ -40,6 +41,17 @@ Public Class C6Test
                 Assert.True(l_Projekt.getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeWirtschaftlichkeitFinanzplan))
                 Assert.False(l_Projekt.getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeStuecklisteMateriallisteMitPreise))
 
+                ' der PDF-Knopf gibt die Anzahlen der Seite an den Druck (eventSetMultipageanzahlen) und druckt; sein
+                ' Speichern-Dialog (falls einer kommt) wird geschlossen, der Ausdruck dann ohne Dialog neben die Projektdatei
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                       If l_Form.Modal Then l_Form.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    DirectCast(l_Seite.Controls.Find("buPrintToPdf", True).Single(), Galnelio.Controls.ButtonLanguage).PerformClick()
+                End Using
                 l_Projekt.praesentationSeitenErzeugen(False, True, False, False)
             End Using
 

@@ -400,6 +400,41 @@ Namespace GUI.Report
             Me.m_grEigeneSeiten = Me.cbEigeneSeiten
             Me.m_grAkkuDiagramme = Me.cbAkkuDiagramme
             Me.m_grNSRUEberpruefung = Me.cbEEGundNSRUEberpruefung
+            ' Je Ausdruckseite ihre Anzahl: die Handler der Kästchen nehmen auch sie (NumericUpDown als Sender) und legen
+            ' die Anzahl in dictAnzahlen ab, das die Druckknöpfe dem Druck übergeben; jede beginnt mit 1, so hält es eine
+            ' Anzahl je Seite (die Bereiche lesen sie ungeprüft, ohne sie brach der Druck ab).
+            Me.legeAnzahlAn(Me.nudIPadProjektdaten, AddressOf cbIPadProjektdatenUebersicht_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudProjektuebersicht, AddressOf cbProjektUebersicht_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudAuslegungInfo, AddressOf cbAuslegungInfo_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudDachzeichnungStrangverschaltung, AddressOf cbStrangverschaltung_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudElektronischeInformation, AddressOf cbElektronischeInformationen_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudElDiagramm, AddressOf cbElektronischesDiagramm_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudDCSchaltPlan, AddressOf cbDCSchaltPlan_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudACAnschlussplan, AddressOf cbACAnschlussplan_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudeDachzeichnungPVGenerator, AddressOf cbDruckeDachzeichnungPVGenerator_CheckedChanged)
+            Me.legeAnzahlAn(Me.nudeDachzeichnungGestellsystem, AddressOf cbDachzeichnungGestellsystem_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungVerschattung, AddressOf cbDachzeichnungVerschattung_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungInfobloecke, AddressOf cbDachzeichnungInfobloecke_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungBemassungInnen, AddressOf cbDachzeichnungBemassungInnen_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungBemassungAussen, AddressOf cbBemassungAussen_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungBemassung, AddressOf cbBemassung_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungBemassungKettenmass, AddressOf cbDachzeichnungBemassungRelativAussen_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungALUGrid, AddressOf cbALUGrid_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungFixZ, AddressOf cbFixZ_CheckedChanged)
+            Me.legeAnzahlAn(Me.numDachzeichnungZenlalioInfo, AddressOf cbDachzeichnungZenlalioInfo_CheckedChanged)
+            Me.legeAnzahlAn(Me.numStuecklisteMaterialliste, AddressOf cbStuecklisteMaterialliste_CheckedChanged)
+            Me.legeAnzahlAn(Me.numStuecklisteMateriallisteMitPreise, AddressOf cbStuecklisteMateriallisteMitPreise_CheckedChanged)
+            Me.legeAnzahlAn(Me.numWirtschaftlichkeitEingabeprotokoll, AddressOf cbWirtschaftlichkeitEingabeprotokoll_CheckedChanged)
+            Me.legeAnzahlAn(Me.numWirtschaftlichkeitFinanzplan, AddressOf cbWirtschaftlichkeitFinanzplan_CheckedChanged)
+            Me.legeAnzahlAn(Me.numWirtschaftlichkeitLiqiditaetsplan, AddressOf cbWirtschaftlichkeitLiqiditaetsplan_CheckedChanged)
+            Me.legeAnzahlAn(Me.numWirtschaftlichkeitErfolgsplan, AddressOf cbWirtschaftlichkeitErfolgsplan_CheckedChanged)
+            Me.legeAnzahlAn(Me.numWirtschaftlichkeitDiagramme, AddressOf cbWirtschaftlichkeitDiagramme_CheckedChanged)
+            Me.legeAnzahlAn(Me.numErtragsminderung, AddressOf cbErtragsminderung_CheckedChanged)
+            Me.legeAnzahlAn(Me.numAntragBundesnetzagentur, AddressOf cbAntragBundesnetzagentur_CheckedChanged)
+            Me.legeAnzahlAn(Me.numEigeneSeiten, AddressOf checkEigeneSeiten)
+            Me.legeAnzahlAn(Me.numAkkuDiagramme, AddressOf cbAkkuDiagramme_CheckedChanged)
+            Me.legeAnzahlAn(Me.numEEGundNSRUEberpruefung, AddressOf cbEEGundNSRUEberpruefung_CheckedChanged)
+
             ' Die Seite: oben die Druckknöpfe, darunter die Auswahl der Ausdruckseiten, je Bereich ein Rahmen mit seinen
             ' Kästchen (gezählt werden die Kästchen in den Rahmen auf panelAuswahl, getAnzahlCheckedCheckboxen).
             Me.SuspendLayout()
@@ -444,6 +479,13 @@ Namespace GUI.Report
             Me.Controls.Add(Me.panelAuswahl)
             Me.Controls.Add(Me.pnlDruckAktionen)
             Me.ResumeLayout(False)
+        End Sub
+
+        ''' <summary>Die Anzahl einer Ausdruckseite: gesperrt, bis ihr Kästchen gewählt ist; ihr Handler legt den Wert ab.</summary>
+        Private Sub legeAnzahlAn(ByVal p_num As Galnelio.Controls.NumericUpDown, ByVal p_handler As Galnelio.Controls.NumericUpDown.ValueChangedEventHandler)
+            p_num.Enabled = False
+            AddHandler p_num.ValueChanged, p_handler
+            p_num.Value = 1
         End Sub
 
         ''' <summary>Ein Rahmen eines Bereichs auf panelAuswahl.</summary>
