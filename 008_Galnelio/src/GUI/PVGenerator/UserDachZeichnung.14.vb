@@ -55,7 +55,9 @@ Partial Public Class UserDachZeichnung
         ' A fresh list that every field adds its parts to during placement.
         listeElemente = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
 
+        ' Each new field first lays its system (as the rail extension does before laying again).
         For Each modulfeld As IModulFeld In StatikModulfelder
+            modulfeld.setzeGestellsystem()
             modulfeld.setzeGestellsystemInRoofelemente(Me.RoofComplete.RoofElements, listeElemente)
         Next
 
@@ -84,8 +86,8 @@ Partial Public Class UserDachZeichnung
         End If
 
         Dim modulfeldAusDachzeichnung As IModulFeld
-        ' CType throws if the frame system does not implement IModulFeld.
-        modulfeldAusDachzeichnung = CType(daten.Gestellsystem, IModulFeld)
+        ' The frame system hands its module field over IGestellsystem.IModulfeld.
+        modulfeldAusDachzeichnung = CType(CType(daten.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem).IModulfeld, IModulFeld)
 
         ' Spacings are read in mm and passed in metres, e.g. 20 mm becomes 0.02. The True pair
         ' comes first, then the False pair, each as vertical then horizontal.
