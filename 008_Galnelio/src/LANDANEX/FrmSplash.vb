@@ -319,7 +319,9 @@ Public Class FrmSplash
         Try
             pfadArr = New String(0) {}
             pfadArr(0) = getPfadWirtschaftlichkeitDaten()
-            p_path_Dst_credit_terms = Galnelio.Helper.IO.CombinePathAndFileName(pfadArr, "Finanzierung")
+            ' Die Kreditkonditionen der Installation kommen unter dem Namen an, unter dem die
+            ' Finanzierungsseite sie liest (LeseKreditkonditionen: Bank.conv).
+            p_path_Dst_credit_terms = Galnelio.Helper.IO.CombinePathAndFileName(pfadArr, "Bank.conv")
 
             If Not File.Exists(p_path_Dst_credit_terms) Then
                 pfadArr = New String(2) {}
