@@ -162,9 +162,14 @@
         Me.rbExport = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbExport", .Visible = False}
         Me.rbCopy = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbCopy", .Visible = False}
         Me.rbBenutzerListe = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbBenutzerListe", .Visible = False}
-        Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
-        Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
-        Me.buUebernehmen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmen", .Visible = False}
+        ' Die Knöpfe, die p_Overview (frmPVSpeicher.3) unter den Namen einer anderen Fassung schaltet, sind die der Seiten:
+        ' Löschen und Neu (wie beim PV-Modul-Editor Neu = Bearbeiten) der Übersicht, und "Übernehmen", das außerhalb der
+        ' Übersicht erscheint, ist Speichern der Bearbeiten-Seite (im PV-Modul-Editor schaltet p_Overview dort buSpeichern).
+        Me.buDelete = Me.buLoeschen
+        Me.buNew = Me.buEdit
+        Me.buUebernehmen = Me.buSave
+        ' Der Dialog öffnet mit der Übersicht (rbBenutzerListe ist die Übersichtsliste der anderen Fassung).
+        Me.rbBenutzerListe.Checked = True
         Me.btn_neueSuche = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "btn_neueSuche", .Visible = False, .Appearance = System.Windows.Forms.Appearance.Button}
         Me.txtHersteller = New Galnelio.Controls.TextBox() With {.Name = "txtHersteller", .Visible = False}
         Me.txtTypenbezeichnung = New Galnelio.Controls.TextBox() With {.Name = "txtTypenbezeichnung", .Visible = False}
@@ -265,7 +270,7 @@
         legeAufSeite(Me.pCopy, New System.Windows.Forms.Control() {Me.upSuche, Me.lvListeCopy, Me.buCloseCopy})
         ' Die übrigen (anderer Fassungen) bleiben verborgen; die beiden Registerseiten TabContainerDatensaetze und
         ' tabBetriebsdaten liegen auf keinem Formular (eine Registerseite außerhalb eines TabControl blendet sich nicht aus).
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.buDelete, Me.buNew, Me.buUebernehmen, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkPvLadung, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher, Me.lvPVSpeicherImportExport, Me.btSuchen, Me.txtLaenderFreigabe}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvPVSpeicher, Me.lvPVSpeicherCopy, Me.LVBatterie, Me.ListViewCopy, Me.lvListeVorlage, Me.panExport, Me.panHinweis, Me.pnlWechselrichterkombination, Me.rbExport, Me.rbCopy, Me.rbBenutzerListe, Me.btn_neueSuche, Me.txtHersteller, Me.txtTypenbezeichnung, Me.txtModulbezeichnung, Me.txtArtikelNr, Me.txtSerie, Me.txtNennspannung, Me.txtGewicht, Me.txtNotiz, Me.txtFreitext, Me.txtEntladetiefe, Me.txtWirkungsgradLaden, Me.txtWirkungsgradEntladen, Me.txtKapazitaet, Me.txtLebensdauer, Me.txtJahresgarantie, Me.txtMaxLadeleistung, Me.txtMaxEntladeleistung, Me.txtAnzahlZellen, Me.tb_Name, Me.tb_Typ, Me.tb_Ladeleistung, Me.tb_Entladeleistung, Me.ComboBoxZuordnung, Me.cboStromwert, Me.cboSystem, Me.labHinweis, Me.labSchreibschutz, Me.labFreigabe, Me.chkPvLadung, Me.CheckBox_MaxLadeleistung, Me.CheckBox_MaxEntladeleistung, Me.CheckBox_Ersatzstrom, Me.CheckBox_Inselfaehig, Me.CheckBox_Dreiphasig, Me.UltraTextEditor_BenutzerPVArtikelnummerSonS, Me.UltraTextEditor_BenutzerPVName, Me.UltraTextEditor_BenutzerPVArtikelnummer, Me.UltraTextEditor_Hersteller, Me.TextBoxDescValueUnit_Zyklen, Me.TextBoxDescValueUnit_Entladetiefe, Me.TextBoxDescValueUnit_Kapazitaet, Me.TextBoxDescValueUnit_Ladewirkungsgrad, Me.TextBoxDescValueUnit_Entladewirkungsgrad, Me.TextBoxDescValueUnit_MaxLadeleistung, Me.TextBoxDescValueUnit_MaxEntladeleistung, Me.UltraComboEditor_Foerderfaehig, Me.UltraComboEditor_Berechnungssystem, Me.grpBox_Daten, Me.grpBox_Spannungen, Me.grpbox_AcDaten, Me.grpbox_DCDaten, Me.grp_speicher, Me.lvPVSpeicherImportExport, Me.btSuchen, Me.txtLaenderFreigabe}
             Me.Controls.Add(ctrl)
         Next
         ' Die Steuerelemente rufen ihre Handler (die Teile der Klasse nennen kein Handles).
@@ -296,6 +301,9 @@
         AddHandler Me.rbCopy.CheckedChanged, AddressOf Me.p_Copy
         AddHandler Me.rbExport.CheckedChanged, AddressOf Me.p_ImportExport
         AddHandler Me.rbBenutzerListe.CheckedChanged, AddressOf Me.p_Overview
+        ' Die Übersichtsliste ist gewählt, solange die Seite Übersicht zu sehen ist (so schaltet der Seitenwechsel die
+        ' Knöpfe über p_Overview, wie beim Kunden- und PV-Modul-Editor).
+        AddHandler Me.pOverview.VisibleChanged, Sub(sender As Object, e As System.EventArgs) Me.rbBenutzerListe.Checked = Me.pOverview.Visible
         AddHandler Me.FormClosing, AddressOf Me.FrmPVModule_FormClosing
     End Sub
 
