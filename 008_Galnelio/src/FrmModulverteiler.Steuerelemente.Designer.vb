@@ -52,8 +52,6 @@
         Me.CmBxAnschlussMessung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "CmBxAnschlussMessung", .Visible = False}
         Me.CmBxAnschlussStrangType = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "CmBxAnschlussStrangType", .Visible = False}
         Me.buCopyExportImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopyExportImport", .Visible = False}
-        Me.buNeu = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNeu", .Visible = False}
-        Me.buBearbeiten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buBearbeiten", .Visible = False}
         Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
         Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
         Me.buDeleteNichtEigeneModule = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDeleteNichtEigeneModule", .Visible = False}
@@ -113,10 +111,14 @@
         Me.buDefaultModul = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDefaultModul"}
         Me.buReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "buReset"}
         Me.buCloseCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCloseCopy"}
+        ' Neu und Bearbeiten, die p_Overview (FrmModulverteiler.5) unter den Namen einer anderen Fassung schaltet, sind
+        ' Bearbeiten der Übersicht (wie beim PV-Modul-Editor Neu = Bearbeiten).
+        Me.buNeu = Me.buEdit
+        Me.buBearbeiten = Me.buEdit
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.buEditNichtEigeneModul, Me.lvListeCopy, Me.buCloseImportExport, Me.buCloseOverview, Me.buCloseEdit, Me.buDefaultModul, Me.buReset, Me.buCloseCopy, Me.lvListeOverview, Me.comboDCAnschlussTyp, Me.labDCAnschlusstyp, Me.tb_Hersteller, Me.tb_ImaxGesamt_A, Me.tb_Beschreibung_EN, Me.tb_Beschreibung_DE, Me.tb_QuerschnittEingang_qmm, Me.tb_QuerschnittAusgang_qmm, Me.tb_ImaxProStrang_A, Me.tb_ImaxProMesskanal_A, Me.tb_StranganzahlMax, Me.tb_Originalpreis_Euro, Me.tb_UdcMax_V, Me.tb_StromstaerkeStrangsicherung, Me.checkbox_Strangueberwachung, Me.lab_Strangueberwachung, Me.checkbox_StrangSicherung, Me.lab_StrangSicherung, Me.comboProduktGruppe, Me.labProduktGruppe, Me.labModulRahmen, Me.comboRabattGruppe, Me.labRabattGruppe, Me.buLoeschen, Me.buEdit, Me.buSave, Me.buCopy, Me.buExport, Me.buImport, Me.lvListeImportExport}
             Me.Controls.Add(ctrl)
         Next
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.lab_ModulName_extern, Me.lab_ModulNameBezeichnung_extern, Me.lab_ModulBezeichnung_extern, Me.tbTKStrom, Me.tbTKSpannung, Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.CmBxAnschlussType, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNeu, Me.buBearbeiten, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtUnterkonstruktion, Me.txtpreis, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.LstVwImportExport, Me.LstVwCopy, Me.LstVwOverview, Me.dgvArtikel, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.lab_ModulName_extern, Me.lab_ModulNameBezeichnung_extern, Me.lab_ModulBezeichnung_extern, Me.tbTKStrom, Me.tbTKSpannung, Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.CmBxAnschlussType, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtUnterkonstruktion, Me.txtpreis, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.LstVwImportExport, Me.LstVwCopy, Me.LstVwOverview, Me.dgvArtikel, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
             Me.Controls.Add(ctrl)
         Next
         ' Die Schaltflächen rufen ihre Handler (die Teile der Klasse nennen kein Handles).
@@ -129,6 +131,10 @@
         AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
         AddHandler Me.buDefaultModul.Click, AddressOf Me.buDefaultModul_Click
         AddHandler Me.buEditNichtEigeneModul.Click, AddressOf Me.buEditNichtEigeneModul_Click
+        ' Der Seitenwechsel schaltet die Knöpfe (p_Overview, wie beim Kunden- und PV-Modul-Editor); außerhalb der Übersicht
+        ' bietet p_Overview das Übernehmen des Dialogs an, und Übernehmen speichert den Verteiler der Maske (buSave_Click).
+        AddHandler Me.pOverview.VisibleChanged, AddressOf Me.p_Overview
+        AddHandler Me.Uebernehmen, AddressOf Me.buSave_Click
     End Sub
 
 End Class
