@@ -22,10 +22,8 @@ Partial Public Class FrmAnsprechpartner
         m_Vorausplanung = p_Vorausplanung
     End Sub
 
-    ' Written from its callers (schreibeWerte): a contact in the mask can be saved - Save, which the constructor hides
-    ' and disables, is shown and enabled on the edit page.
+    ' Written from its callers (schreibeWerte): a contact in the mask can be saved.
     Private Sub setDaten()
-        buSave.Visible = True
         buSave.Enabled = True
     End Sub
 

@@ -44,6 +44,12 @@ Partial Public Class FrmAnsprechpartner
         AddHandler Me.buUebernehmeAnsprechpartner.Click, AddressOf Me.buUebernehmeAnsprechpartner_Click
         AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
         AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
+        ' Wie im Kunden-Editor (FrmKundendaten.5, p_Overview): außerhalb der Übersicht ist Speichern zu sehen und eingeschaltet,
+        ' auf der Übersicht aus (der Konstruktor blendet es aus; p_Overview dieser Fassung schaltet nur buNew2Close).
+        AddHandler Me.pOverview.VisibleChanged, Sub(sender As Object, e As System.EventArgs)
+                                                    Me.buSave.Visible = Not Me.pOverview.Visible
+                                                    Me.buSave.Enabled = Not Me.pOverview.Visible
+                                                End Sub
     End Sub
 
 End Class

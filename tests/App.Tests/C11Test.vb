@@ -58,22 +58,20 @@ Public Class C11Test
         End Try
     End Sub
 
-    ''' <summary>Ansprechpartner-Editor: ein Kontakt, mit "Bearbeiten" in die Maske geholt, kann auf der Seite Bearbeiten gespeichert werden.</summary>
+    ''' <summary>Ansprechpartner-Editor: auf der Seite Bearbeiten kann ein Kontakt gespeichert werden, auch der erste (leere Liste).</summary>
     <Fact>
-    Public Sub AnsprechpartnerEditor_SpeichernNachBearbeiten()
+    Public Sub AnsprechpartnerEditor_SpeichernAufDerSeiteBearbeiten()
         Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
         Dim l_Start As New W20Startzustand()
         Try
             ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
-            Dim l_Liste As New List(Of Galnelio.Kontakt.Ansprechpartner) From {New Galnelio.Kontakt.Ansprechpartner("Eva", "Berg", "", "", "")}
-            Using l_Frm As New FrmAnsprechpartner(Nothing, "", l_Liste, Function(p_Text) p_Text, True)
+            Using l_Frm As New FrmAnsprechpartner(Nothing, "", New List(Of Galnelio.Kontakt.Ansprechpartner), Function(p_Text) p_Text, True)
                 l_Frm.Show()
                 Assert.False(l_Frm.buSave.Visible)
-                l_Frm.lvListeOverview.Items(0).Selected = True
-                l_Frm.buEdit.PerformClick()
                 l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
-                Assert.Equal("Berg", l_Frm.labNachName.Text)
                 Assert.True(l_Frm.buSave.Visible AndAlso l_Frm.buSave.Enabled)
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
+                Assert.False(l_Frm.buSave.Enabled)
             End Using
         Finally
             l_Start.Dispose()
