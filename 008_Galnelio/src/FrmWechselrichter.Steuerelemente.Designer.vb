@@ -904,6 +904,16 @@ Partial Public Class FrmWechselrichter
         AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
         AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
         AddHandler Me.lvListeOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
+        ' Die Seiten schalten beim Wechsel ihre Bereiche (p_Overview, p_ImportExport, p_Copy, wie beim Kunden- und
+        ' PV-Modul-Editor); außerhalb der Übersicht ist Speichern zu sehen und eingeschaltet, wie im Kunden-Editor
+        ' (FrmKundendaten.5, p_Overview; der Konstruktor blendet es aus, p_Overview dieser Fassung schaltet nur panBearbeiten).
+        AddHandler Me.pOverview.VisibleChanged, AddressOf Me.p_Overview
+        AddHandler Me.pImportExport.VisibleChanged, AddressOf Me.p_ImportExport
+        AddHandler Me.pCopy.VisibleChanged, AddressOf Me.p_Copy
+        AddHandler Me.pOverview.VisibleChanged, Sub(sender As Object, e As System.EventArgs)
+                                                    Me.buSave.Visible = Not Me.pOverview.Visible
+                                                    Me.buSave.Enabled = Not Me.pOverview.Visible
+                                                End Sub
 
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(1060, 700)

@@ -79,4 +79,25 @@ Public Class C11Test
         End Try
     End Sub
 
+    ''' <summary>Wechselrichter-Editor: außerhalb der Übersicht ist Speichern zu sehen und eingeschaltet, auf der Übersicht aus.</summary>
+    <Fact>
+    Public Sub WechselrichterEditor_SpeichernAufDerSeiteBearbeiten()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Using l_Frm As New FrmWechselrichter(Nothing, "", New List(Of PVscout.Artikel.Wechselrichter), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+                l_Frm.Show()
+                Assert.False(l_Frm.buSave.Visible)
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
+                Assert.True(l_Frm.buSave.Visible AndAlso l_Frm.buSave.Enabled)
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
+                Assert.False(l_Frm.buSave.Enabled)
+            End Using
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+        End Try
+    End Sub
+
 End Class
