@@ -2296,11 +2296,23 @@ Partial Public Class RoofElemente
     ''' <summary>Ungueltige Bereiche (Raender), beim Aktualisieren der Regionen gesammelt.</summary>
     Public Property UnvalidRegion As New Region(Rectangle.Empty)
 
-    ''' <summary>Die Region beschraenkt auf die Dachflaeche.</summary>
+    ''' <summary>
+    ''' Die Region beschraenkt auf die Dachflaeche. Der Aufrufer (AddModul) gibt die gueltige Flaeche in mm
+    ''' (GetRegionValidReal), die schon auf dem Dach liegt; der Schnitt mit m_RoofRegion (cm) mischte die Einheiten und
+    ''' ueberlief in mm die Flaechengrenze von Mono's GDI+ (siehe PruefeModulPosition).
+    ''' </summary>
     Public Function BereinigeRegion(ByVal p_Region As Region) As Region
-        Dim bereinigt As Region = p_Region.Clone()
-        If m_RoofRegion IsNot Nothing Then bereinigt.Intersect(m_RoofRegion)
-        Return bereinigt
+        Return p_Region.Clone()
+    End Function
+
+    ''' <summary>Eine Region in mm in cm (Mono's GDI+ rastert Flaechen mit einem Bit je Einheit, siehe PruefeModulPosition).</summary>
+    Private Shared Function InZentimeter(ByVal p_Region_mm As Region) As Region
+        Dim region_cm As Region = p_Region_mm.Clone()
+        Using inCm As New System.Drawing.Drawing2D.Matrix()
+            inCm.Scale(0.1F, 0.1F)
+            region_cm.Transform(inCm)
+        End Using
+        Return region_cm
     End Function
 
     ''' <summary>True, wenn die Region ganz auf dem Dach liegt.</summary>
@@ -2332,14 +2344,19 @@ Partial Public Class RoofElemente
         Return Not schnitt.IsEmpty(p_Graphics)
     End Function
 
-    ''' <summary>True, wenn die Flaeche des Pfades ganz in der gueltigen Region liegt.</summary>
+    ''' <summary>
+    ''' True, wenn der Bereich (mm) in die gueltige Flaeche (mm) reicht, also Platz hat; ob jedes Modul ganz darin liegt,
+    ''' prueft IstModulPlatzierbar (AddModul prueft eine Spalte um 10 mm nach links verschoben: ganz darin lag die Spalte
+    ''' am linken Rand nie). Geprueft in cm.
+    ''' </summary>
     Public Function IstBereichFrei(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
-        Return Me.IsRegionInRegion(New Region(p_BereichPfad), p_GueltigeRegion)
+        If p_GueltigeRegion Is Nothing Then Return False
+        Return Me.IsRegionIntersectingRegion(InZentimeter(New Region(p_BereichPfad)), InZentimeter(p_GueltigeRegion))
     End Function
 
-    ''' <summary>True, wenn die Flaeche des Pfades ganz im Dachumriss liegt.</summary>
+    ''' <summary>True, wenn die Flaeche des Pfades (mm) ganz im Dachumriss (cm, m_Points) liegt.</summary>
     Public Function IstBereichInnerhalb(ByVal p_DachPfad As Drawing2D.GraphicsPath, ByVal p_BereichPfad As Drawing2D.GraphicsPath, ByVal p_GueltigeRegion As Region) As Boolean
-        Return Me.IsRegionInRegion(New Region(p_BereichPfad), New Region(p_DachPfad))
+        Return Me.IsRegionInRegion(InZentimeter(New Region(p_BereichPfad)), New Region(p_DachPfad))
     End Function
 
     ''' <summary>True, wenn ein Teil des Pfades ausserhalb der gueltigen Dachflaeche liegt.</summary>
@@ -2543,8 +2560,12 @@ Partial Public Class RoofElemente
         Me.UpdateRegion()
     End Sub
 
+    ''' <summary>
+    ''' Die Anzeige neu: die Zeichenebene ist ein Bild (UpdateRoofElemente malt Dach, Module, Schatten und Objekte darauf),
+    ''' ein Invalidate allein zeigte neu platzierte Module nicht.
+    ''' </summary>
     Public Sub AktualisiereAnzeige()
-        Me.Invalidate()
+        Me.UpdateScreen(Me.parentRoof)
     End Sub
 
     Public Sub AktualisiereModule()
@@ -3024,12 +3045,19 @@ Partial Public Class RoofElemente
         Return groesse.Width > 0 AndAlso groesse.Height > 0
     End Function
 
-    ''' <summary>Bereich (Pixel), in dem Module platziert werden: der vorgegebene Bereich oder die gueltige Dachflaeche.</summary>
+    ''' <summary>
+    ''' Bereich (Pixel), in dem Module platziert werden: der vorgegebene Bereich oder die gueltige Dachflaeche. Diese ist
+    ''' in mm (GetRegionValidReal); in Pixel wie ErzeugeModul die Lage eines Moduls rechnet (mm / 10 * Massstab + Versatz),
+    ''' denn AddModul rechnet den Bereich so zurueck in mm.
+    ''' </summary>
     Public Function ErmittlePlatzierungsbereich() As RectangleF
         If Not Me.Bereich.IsEmpty Then Return Me.Bereich
+        Dim flaeche_mm As RectangleF
         Using grafik As Graphics = Me.CreateGraphics()
-            Return Me.GetRegionValidReal(0, False).GetBounds(grafik)
+            flaeche_mm = Me.GetRegionValidReal(0, False).GetBounds(grafik)
         End Using
+        Return New RectangleF(flaeche_mm.X / 10 * Me.ScaleFactor + m_OffsetXTemp_cm, flaeche_mm.Y / 10 * Me.ScaleFactor + m_OffsetYTemp_cm,
+                              flaeche_mm.Width / 10 * Me.ScaleFactor, flaeche_mm.Height / 10 * Me.ScaleFactor)
     End Function
 
     ''' <summary>Legt ein Modul der Ausrichtung an der Position (mm auf dem Dach) an, so wie AddModulFeld es tut.</summary>
@@ -3050,9 +3078,8 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Function IstModulPlatzierbar(ByVal p_BereichInnerhalb As Boolean, ByVal p_SpalteFrei As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_DachRegion As Region, ByVal p_RegionValid As Region) As Boolean
         If p_Modul Is Nothing OrElse Not p_SpalteFrei Then Return False
-        Dim flaeche As New Region(New Rectangle(p_Modul.Location, New Size(p_Modul.Width, p_Modul.Height)))
-        If p_RegionValid IsNot Nothing AndAlso Not Me.IsRegionInRegion(flaeche, p_RegionValid) Then Return False
-        Return Not Me.HasModulOn(New Rectangle(p_Modul.PositionInMM, Size.Round(p_Modul.sizeInMM)))
+        ' die gueltige Flaeche ist in mm (GetRegionValidReal): die Pruefung der Modulposition in mm, wie beim Modulfeld
+        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Nothing, p_RegionValid)
     End Function
 
     Public Sub VorbereitenModulplatzierung()
