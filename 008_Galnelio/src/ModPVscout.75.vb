@@ -618,6 +618,7 @@ Module ModPVscout
         Add_eventStarteAngebotstext(p_frmMain, New FrmMain.eventStarteAngebotstextEventHandler(AddressOf g_dlgMain_eventStarteAngebotstext))
         Add_RoofSelectedChanged(p_frmMain, New FrmMain.RoofSelectedChangedEventHandler(AddressOf g_dlgMain_RoofSelectedChanged))
         Add_eventGeneratorDatenHolen(p_frmMain, New FrmMain.eventGeneratorDatenHolenEventHandler(AddressOf g_dlgMain_eventGeneratorDatenHolen))
+        Add_SchreibeGeneratorDatenAufDachZeichnungGui(p_frmMain, New FrmMain.SchreibeGeneratorDatenAufDachZeichnungGuiEventHandler(AddressOf g_dlgMain_SchreibeGeneratorDatenAufDachZeichnungGui))
         Add_SchreibeGeneratorDatenAufGeneratorDatenGui(p_frmMain, New FrmMain.SchreibeGeneratorDatenAufGeneratorDatenGuiEventHandler(AddressOf g_dlgMain_SchreibeGeneratorDatenAufGeneratorDatenGui))
         Add_LeseGeneratorDatenVonGeneratorDatenGui(p_frmMain, New FrmMain.LeseGeneratorDatenVonGeneratorDatenGuiEventHandler(AddressOf g_dlgMain_LeseGeneratorDatenVonGeneratorDatenGui))
         Add_eventSchreibeWerteVonPraesentationAufGui(p_frmMain, New FrmMain.eventSchreibeWerteVonPraesentationAufGuiEventHandler(AddressOf g_dlgMain_eventSchreibeWerteVonPraesentationAufGui))

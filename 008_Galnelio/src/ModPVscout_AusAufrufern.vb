@@ -549,15 +549,15 @@ Partial Public Module ModPVscout
         End Get
     End Property
 
-    ' Written from its callers: the roof drawing of the view becomes the generator's drawing and is handed
-    ' to the view's function.
+    ' Written from its callers: the roof drawing of the view becomes the generator's drawing and is handed,
+    ' with the project, to the view's function (UserDachZeichnung.schreibeWerte takes sender and project).
     Private Sub UebertrageGeneratorDaten(ByVal func As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Projekt As Projekt)
         If p_Dach Is Nothing Then
             g_dlgGenerator.Dachzeichnung = Nothing
         Else
             g_dlgGenerator.Dachzeichnung = New GeneratorDach With {.Daten = p_Dach, .Titel = p_Dach.Name}
         End If
-        If func IsNot Nothing Then execute(func, p_Dach)
+        If func IsNot Nothing Then execute(func, p_Dach, p_Projekt)
     End Sub
 
     ' Written from its callers: the string-wiring page, when shown, asks the main window for its data
