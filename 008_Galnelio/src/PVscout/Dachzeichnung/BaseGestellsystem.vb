@@ -178,12 +178,13 @@ LBL_EXIT:
             End Get
         End Property
         ''' <summary>
-        ''' Der Hersteller als Wert von PVscout.Gestellsystem.Hersteller: der Schlüssel, den jedes System
-        ''' seinem Konstruktor gibt, ist dessen Name (Hersteller.X.ToString()).
+        ''' Der Hersteller als Wert von PVscout.Gestellsystem.Hersteller, wie der Verwalter ihn dem System
+        ''' zuordnet (GestellsystemManager.getGestellsystemHersteller); MelvaTo_OneFitsAll (Hersteller
+        ''' Galnelio) gibt seiner Basis keinen Schlüssel, aus dem er sich lesen ließe.
         ''' </summary>
         Public ReadOnly Property Hersteller As PVscout.Gestellsystem.Hersteller
             Get
-                Return CType([Enum].Parse(GetType(PVscout.Gestellsystem.Hersteller), Me.GestellsystemherstellerKey), PVscout.Gestellsystem.Hersteller)
+                Return PVscout.Gestellsystem.GestellsystemManager.getGestellsystemHersteller(Me)
             End Get
         End Property
         Public ReadOnly Property GestellsystemHersteller() As String
