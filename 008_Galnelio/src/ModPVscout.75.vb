@@ -561,6 +561,8 @@ Module ModPVscout
         AddSchneelastzoneChanged(p_frmMain, New FrmMain.SchneelastzoneChangedEventHandler(AddressOf g_dlgMain_SchneelastzoneChanged))
         AddKabelquerschnitt_AbZaehler_Changed(p_frmMain, New FrmMain.Kabelquerschnitt_AbZaehler_ChangedEventHandler(AddressOf g_dlgMain_Kabelquerschnitt_AbZaehler_Changed))
         AddWindlastzoneChanged(p_frmMain, New FrmMain.WindlastzoneChangedEventHandler(AddressOf g_dlgMain_WindlastzoneChanged))
+        ' the location page's manual snow and wind load reach the project as its zones do (AddLasteingabeWechseln was called by nobody)
+        AddLasteingabeWechseln(p_frmMain, New FrmMain.LasteingabeWechselnEventHandler(AddressOf g_dlgMain_LasteingabeChanged))
         AddKabelmaterialHV_Changed(p_frmMain, New FrmMain.KabelmaterialHV_ChangedEventHandler(AddressOf g_dlgMain_KabelmaterialHV_Changed))
         AddVerlegeartHV_Changed(p_frmMain, New FrmMain.VerlegeartHV_ChangedEventHandler(AddressOf g_dlgMain_VerlegeartHV_Changed))
         AddKabellaenge_AbHV_Changed(p_frmMain, New FrmMain.Kabellaenge_AbHV_ChangedEventHandler(AddressOf g_dlgMain_Kabellaenge_AbHV_Changed))

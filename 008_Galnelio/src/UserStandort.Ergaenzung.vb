@@ -35,7 +35,19 @@ Partial Public Class UserStandort
     Public Sub schreibeWerteAufGUI(ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
         If p_Projekt Is Nothing Then Return
         Me.Standort = New Standortangaben With {.manuelleLasteingabe = p_Projekt.LasteingabeManuell, .Gelaendekategorie = p_Projekt.GK}
+        ' The manual loads, once entered (Decimal.MinValue: not entered), so that leaving the page
+        ' hands them on unchanged.
+        cbx_manuelleLasteingabe.Checked = p_Projekt.LasteingabeManuell
+        If p_Projekt.Windgeschwindigkeit_Manuell <> Decimal.MinValue Then txtWindlastzone.schreibeValue(CStr(p_Projekt.Windgeschwindigkeit_Manuell))
+        If p_Projekt.SchneelastAmBoden_Manuell <> Decimal.MinValue Then txtSchneelastzone.schreibeValue(CStr(p_Projekt.SchneelastAmBoden_Manuell))
         schreibeZonenWerte(p_Projekt, p_refreshComboBox)
+    End Sub
+
+    ' Written from the page's manual load rows (grpSWManuell) and allowToNavigate, which checks them
+    ' only while manual load entry is ticked: ticking shows them, as the page's other version does
+    ' (setVisibleManuelleLasteingabe).
+    Private Sub cbx_manuelleLasteingabe_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbx_manuelleLasteingabe.CheckedChanged
+        grpSWManuell.Visible = cbx_manuelleLasteingabe.Checked
     End Sub
 
     ' Written from its callers: the entered height is reported as the user's height.
@@ -47,9 +59,11 @@ Partial Public Class UserStandort
         m_Ortstyp = p_kompletteStandortID
     End Sub
 
-    ' Written from its callers (setDeaktiv): the screen's values are stored in the project.
+    ' Written from its callers (setDeaktiv): the screen's values are stored in the project, the
+    ' manual load entry as SaveMe hands it on.
     Private Sub speichern()
         saveGK()
+        RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtWindlastzone.getValueAsDouble(0.0), txtSchneelastzone.getValueAsDouble(0.0))
     End Sub
 
     ' Written from its callers: status entries go to the main window's status monitor.

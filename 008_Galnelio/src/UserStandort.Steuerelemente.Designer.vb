@@ -45,10 +45,30 @@ Partial Class UserStandort
     Friend WithEvents pGelaendeKategorie5 As New Galnelio.Controls.RadioButton.RadioButtonPicture()
     Friend WithEvents labHNN As New System.Windows.Forms.NumericUpDown()
     Friend WithEvents keyinBenutzerHNN As New System.Windows.Forms.NumericUpDown()
-    Friend WithEvents txt_Windlast As New Galnelio.Controls.TextBox()
-    Friend WithEvents txt_Schneelast As New Galnelio.Controls.TextBox()
-    Friend WithEvents txtWindlastzone As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents txtSchneelastzone As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    ' The manual loads the code reads under two names each (allowToNavigate: txt_Windlast and
+    ' txt_Schneelast, SaveMe: txtWindlastzone and txtSchneelastzone) are the designer's rows of the
+    ' manual entry group grpSWManuell: wind speed (labWindgeschwindigkeit) and ground snow load
+    ' (labSchneelastAmBoden), the project's Windgeschwindigkeit_Manuell and SchneelastAmBoden_Manuell.
+    Private ReadOnly Property txtWindlastzone As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return labWindgeschwindigkeit
+        End Get
+    End Property
+    Private ReadOnly Property txtSchneelastzone As Galnelio.Controls.TextBoxDescValueUnitLanguage
+        Get
+            Return labSchneelastAmBoden
+        End Get
+    End Property
+    Private ReadOnly Property txt_Windlast As System.Windows.Forms.TextBox
+        Get
+            Return labWindgeschwindigkeit.txtValue
+        End Get
+    End Property
+    Private ReadOnly Property txt_Schneelast As System.Windows.Forms.TextBox
+        Get
+            Return labSchneelastAmBoden.txtValue
+        End Get
+    End Property
     Friend WithEvents LBL_KM_Kueste As New Galnelio.Controls.LabelLanguage()
     Friend WithEvents chkUZKueste As New Galnelio.Controls.CheckBoxLanguage()
     Friend WithEvents cbx_manuelleLasteingabe As New Galnelio.Controls.CheckBoxLanguage()
@@ -117,8 +137,25 @@ Partial Class UserStandort
         Me.cbx_manuelleLasteingabe.Width = 380
         Me.cbx_manuelleLasteingabe.Text = Galnelio.Sprache.Sprache.getText("manuelle Lasteingabe")
         Me.keyinBenutzerHNN.Location = New System.Drawing.Point(200, 315)
+        ' The manual load entry: its two rows in their group, shown while manual load entry is ticked.
+        Me.labSchneelastAmBoden.Location = New System.Drawing.Point(10, 20)
+        Me.labSchneelastAmBoden.Width = 250
+        Me.labSchneelastAmBoden.DescriptionWidth = 125
+        Me.labSchneelastAmBoden.TextBoxWidth = 70
+        Me.labSchneelastAmBoden.TextDescription = Galnelio.Sprache.Sprache.getText("Schneelast am Boden")
+        Me.labSchneelastAmBoden.TextUnit = "kN/m²"
+        Me.labWindgeschwindigkeit.Location = New System.Drawing.Point(10, 50)
+        Me.labWindgeschwindigkeit.Width = 250
+        Me.labWindgeschwindigkeit.DescriptionWidth = 125
+        Me.labWindgeschwindigkeit.TextBoxWidth = 70
+        Me.labWindgeschwindigkeit.TextDescription = Galnelio.Sprache.Sprache.getText("Windgeschwindigkeit")
+        Me.labWindgeschwindigkeit.TextUnit = "m/s"
+        Me.grpSWManuell.Location = New System.Drawing.Point(410, 185)
+        Me.grpSWManuell.Size = New System.Drawing.Size(265, 85)
+        Me.grpSWManuell.Visible = False
+        Me.grpSWManuell.Controls.AddRange(New System.Windows.Forms.Control() {Me.labSchneelastAmBoden, Me.labWindgeschwindigkeit})
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.UserStandortAuswahl1, Me.labAuswahlSLZSmall, Me.comboSchneelastzone, Me.labAuswahlWLZSmall, Me.comboWindlastzone,
-                                                                 Me.labAuswahlGelaendekategorieSmall, Me.comboGelaendekategorie, Me.cbx_manuelleLasteingabe, Me.keyinBenutzerHNN})
+                                                                 Me.labAuswahlGelaendekategorieSmall, Me.comboGelaendekategorie, Me.cbx_manuelleLasteingabe, Me.keyinBenutzerHNN, Me.grpSWManuell})
         Me.init_SZ_WZ_DE()
         Me.init_GK_DE()
         Me.add_Zone_ComboHandler()

@@ -73,9 +73,9 @@ Partial Public Class UserStandort
         raiseBenutzerHNN()
         suppressRaiseNextChanged = False
 
-        ' Raised after the HNN step, so listeners get the manual-entry switch and both load zones after that
-        ' step has run. Each zone is read with 0.0 as the argument.
-        RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtSchneelastzone.getValueAsDouble(0.0), txtWindlastzone.getValueAsDouble(0.0))
+        ' Raised after the HNN step, so listeners get the manual-entry switch and both loads after that
+        ' step has run, wind before snow as the event declares them. Each is read with 0.0 as the argument.
+        RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtWindlastzone.getValueAsDouble(0.0), txtSchneelastzone.getValueAsDouble(0.0))
 
         m_raiseBenutzerHnn = False
 

@@ -1,0 +1,77 @@
+Imports System.Linq
+Imports System.Reflection
+Imports Galnelio.Controls.Navigation
+Imports Xunit
+
+''' <summary>
+''' Issue 11: die manuelle Lasteingabe der Standortmaske im Hauptfenster, wie der Start es baut.
+''' </summary>
+Public Class D4Test
+
+    Private Shared Function klickeSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String) As UserSubNavItem
+        p_Hauptfenster.navRegisterkarten.Tabs.setAktive("Q07Anl")
+        System.Windows.Forms.Application.DoEvents()
+        Dim schritt = p_Hauptfenster.navUserSubNavContainer.SelectedGroup.ItemList.Single(Function(i) i.userControlName = p_Name)
+        GetType(UserSubNavItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(schritt, {EventArgs.Empty})
+        Return schritt
+    End Function
+
+    Private Shared Sub mitStandortmaske(ByVal p_Pruefung As Action(Of FrmMain, UserStandort))
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                hauptfenster.initialisieren()
+                hauptfenster.Show()
+                klickeSchritt(hauptfenster, "Standort")
+                Dim seite = Assert.IsType(Of UserStandort)(hauptfenster.m_userFrame.SelectedElement)
+                seite.cbx_manuelleLasteingabe.Checked = True
+                ' das Ankreuzen zeigt die Felder (vorher lag keines auf der Maske)
+                Assert.True(seite.grpSWManuell.Visible)
+                p_Pruefung(hauptfenster, seite)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Schneelast am Boden und Windgeschwindigkeit, von Hand eingegeben, stehen nach dem Verlassen
+    ''' der Maske im Projekt, und die Statik rechnet mit ihnen (vorher erreichte die Eingabe das
+    ''' Projekt nie, und SaveMe gab die Schneelast als Wind weiter).
+    ''' </summary>
+    <Fact>
+    Public Sub Manuelle_Lasten_erreichen_Projekt_und_Statik()
+        mitStandortmaske(
+            Sub(hauptfenster, seite)
+                seite.labSchneelastAmBoden.txtValue.Text = CStr(1.5D)
+                seite.labWindgeschwindigkeit.txtValue.Text = CStr(28D)
+                klickeSchritt(hauptfenster, "Projektdaten")
+
+                Assert.IsNotType(Of UserStandort)(hauptfenster.m_userFrame.SelectedElement)
+                Assert.True(ModPVscout.g_projekt.LasteingabeManuell)
+                Assert.Equal(1.5D, ModPVscout.g_projekt.SchneelastAmBoden_Manuell)
+                Assert.Equal(28D, ModPVscout.g_projekt.Windgeschwindigkeit_Manuell)
+                Dim lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(ModPVscout.g_projekt, Nothing)
+                Assert.Equal(1.5D, lasten.Item1)
+                Assert.Equal(0.49D, lasten.Item2)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Ist die manuelle Lasteingabe angekreuzt und die Schneelast leer, bleibt die Maske stehen und
+    ''' das leere Feld wird rot (die Prüfung las Felder, die nicht auf der Maske lagen).
+    ''' </summary>
+    <Fact>
+    Public Sub Leere_manuelle_Schneelast_haelt_die_Maske()
+        mitStandortmaske(
+            Sub(hauptfenster, seite)
+                seite.labWindgeschwindigkeit.txtValue.Text = CStr(28D)
+                klickeSchritt(hauptfenster, "Projektdaten")
+
+                Assert.Same(seite, hauptfenster.m_userFrame.SelectedElement)
+                Assert.Equal(System.Drawing.Color.Red, seite.labSchneelastAmBoden.txtValue.BackColor)
+                Assert.False(ModPVscout.g_projekt.LasteingabeManuell)
+            End Sub)
+    End Sub
+
+End Class
