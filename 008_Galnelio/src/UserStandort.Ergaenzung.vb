@@ -35,11 +35,11 @@ Partial Public Class UserStandort
     Public Sub schreibeWerteAufGUI(ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
         If p_Projekt Is Nothing Then Return
         Me.Standort = New Standortangaben With {.manuelleLasteingabe = p_Projekt.LasteingabeManuell, .Gelaendekategorie = p_Projekt.GK}
-        ' The manual loads, once entered (Decimal.MinValue: not entered), so that leaving the page
-        ' hands them on unchanged.
+        ' The manual loads as the project holds them (Decimal.MinValue: not entered, an empty field),
+        ' so that leaving the page hands them on unchanged.
         cbx_manuelleLasteingabe.Checked = p_Projekt.LasteingabeManuell
-        If p_Projekt.Windgeschwindigkeit_Manuell <> Decimal.MinValue Then txtWindlastzone.schreibeValue(CStr(p_Projekt.Windgeschwindigkeit_Manuell))
-        If p_Projekt.SchneelastAmBoden_Manuell <> Decimal.MinValue Then txtSchneelastzone.schreibeValue(CStr(p_Projekt.SchneelastAmBoden_Manuell))
+        txtWindlastzone.schreibeValue(If(p_Projekt.Windgeschwindigkeit_Manuell = Decimal.MinValue, String.Empty, CStr(p_Projekt.Windgeschwindigkeit_Manuell)))
+        txtSchneelastzone.schreibeValue(If(p_Projekt.SchneelastAmBoden_Manuell = Decimal.MinValue, String.Empty, CStr(p_Projekt.SchneelastAmBoden_Manuell)))
         schreibeZonenWerte(p_Projekt, p_refreshComboBox)
     End Sub
 

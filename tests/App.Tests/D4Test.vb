@@ -16,9 +16,9 @@ Public Class D4Test
         Return schritt
     End Function
 
-    Private Shared Sub mitStandortmaske(ByVal p_Pruefung As Action(Of FrmMain, UserStandort))
+    Private Shared Sub mitStandortmaske(ByVal p_Pruefung As Action(Of FrmMain, UserStandort), Optional ByVal p_Projekt As Projekt = Nothing)
         Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt = If(p_Projekt, New Projekt())
             Using hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = hauptfenster
                 ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
@@ -26,9 +26,6 @@ Public Class D4Test
                 hauptfenster.Show()
                 klickeSchritt(hauptfenster, "Standort")
                 Dim seite = Assert.IsType(Of UserStandort)(hauptfenster.m_userFrame.SelectedElement)
-                seite.cbx_manuelleLasteingabe.Checked = True
-                ' das Ankreuzen zeigt die Felder (vorher lag keines auf der Maske)
-                Assert.True(seite.grpSWManuell.Visible)
                 p_Pruefung(hauptfenster, seite)
             End Using
         End Using
@@ -43,6 +40,9 @@ Public Class D4Test
     Public Sub Manuelle_Lasten_erreichen_Projekt_und_Statik()
         mitStandortmaske(
             Sub(hauptfenster, seite)
+                seite.cbx_manuelleLasteingabe.Checked = True
+                ' das Ankreuzen zeigt die Felder (vorher lag keines auf der Maske)
+                Assert.True(seite.grpSWManuell.Visible)
                 seite.labSchneelastAmBoden.txtValue.Text = CStr(1.5D)
                 seite.labWindgeschwindigkeit.txtValue.Text = CStr(28D)
                 klickeSchritt(hauptfenster, "Projektdaten")
@@ -58,6 +58,24 @@ Public Class D4Test
     End Sub
 
     ''' <summary>
+    ''' Ein Projekt mit von Hand eingegebenen Lasten öffnet die Maske angekreuzt mit seinen Werten,
+    ''' und das Verlassen lässt sie, wie sie sind.
+    ''' </summary>
+    <Fact>
+    Public Sub Eingegebene_Lasten_des_Projekts_stehen_auf_der_Maske()
+        Dim projekt As New Projekt() With {.LasteingabeManuell = True, .SchneelastAmBoden_Manuell = 2.25D, .Windgeschwindigkeit_Manuell = 25D}
+        mitStandortmaske(
+            Sub(hauptfenster, seite)
+                Assert.True(seite.grpSWManuell.Visible)
+                Assert.Equal(2.25, seite.labSchneelastAmBoden.getValueAsDouble())
+                klickeSchritt(hauptfenster, "Projektdaten")
+                Assert.True(projekt.LasteingabeManuell)
+                Assert.Equal(2.25D, projekt.SchneelastAmBoden_Manuell)
+                Assert.Equal(25D, projekt.Windgeschwindigkeit_Manuell)
+            End Sub, projekt)
+    End Sub
+
+    ''' <summary>
     ''' Ist die manuelle Lasteingabe angekreuzt und die Schneelast leer, bleibt die Maske stehen und
     ''' das leere Feld wird rot (die Prüfung las Felder, die nicht auf der Maske lagen).
     ''' </summary>
@@ -65,6 +83,7 @@ Public Class D4Test
     Public Sub Leere_manuelle_Schneelast_haelt_die_Maske()
         mitStandortmaske(
             Sub(hauptfenster, seite)
+                seite.cbx_manuelleLasteingabe.Checked = True
                 seite.labWindgeschwindigkeit.txtValue.Text = CStr(28D)
                 klickeSchritt(hauptfenster, "Projektdaten")
 
