@@ -1017,7 +1017,12 @@ Partial Public Class RoofElemente
 
     Public Property Strangrichtung As Object
 
-    Public Property StrangverschaltungAktiv As Boolean
+    ''' <summary>Whether the drawing shows the string wiring (string or cabling view), as its modules then draw their strings.</summary>
+    Public ReadOnly Property StrangverschaltungAktiv As Boolean
+        Get
+            Return Me.istDachzeichnungStrangverschaltung()
+        End Get
+    End Property
 
     Public Sub StrangverschaltungAktualisieren()
     End Sub
@@ -1639,7 +1644,11 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Property istStrangverschaltungAktiv As Boolean
+    Public ReadOnly Property istStrangverschaltungAktiv As Boolean
+        Get
+            Return Me.StrangverschaltungAktiv
+        End Get
+    End Property
 
     Public Property istVerschaltungsModus As Boolean
 

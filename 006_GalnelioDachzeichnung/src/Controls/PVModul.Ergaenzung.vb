@@ -128,19 +128,23 @@ Partial Class PVModul
 
     Public Property ModulGroesse As Object
 
-    Public Property textColor As System.Drawing.Color
+    ' The colours drawStrangverschaltung paints a module with in string view (without them it
+    ' failed on a brush of Nothing and the module kept its plain picture): black text, hatch and
+    ' frame, the string's label on white, an unwired module in grey trellis.
 
-    Public Property colorBsp As Color
+    Public Property textColor As System.Drawing.Color = Color.Black
 
-    Public Property colorStrangFirstPdf As Color
+    Public Property colorBsp As Color = Color.Black
 
-    Public Property bgColorStrangNotSet As System.Drawing.Brush
+    Public Property colorStrangFirstPdf As Color = Color.Black
 
-    Public Property bgStrang As System.Drawing.Brush
+    Public Property bgColorStrangNotSet As System.Drawing.Brush = Brushes.LightGray
 
-    Public Property textBrush As System.Drawing.Brush
+    Public Property bgStrang As System.Drawing.Brush = Brushes.White
 
-    Public Property colorStrangNotSet As System.Drawing.Color
+    Public Property textBrush As System.Drawing.Brush = Brushes.Black
+
+    Public Property colorStrangNotSet As System.Drawing.Color = Color.LightGray
 
     Public Property SizeScaled As System.Drawing.SizeF
 

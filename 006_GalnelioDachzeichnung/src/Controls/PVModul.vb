@@ -35,7 +35,8 @@ Partial Public Class PVModul
 	Dim m_Clicked As Boolean
 	Dim m_Hochkant As Boolean
 	Dim m_PositionInMM As Point
-	Dim m_Penseleted As Pen
+	' the frame of a selected module (default colour of the drawing settings); the module's pictures inset by its width
+	Dim m_Penseleted As Pen = New Pen(New Farbeinstellungen().ModulumrahmungSelektiert)
 	Dim m_Shiftflag As Boolean
 	Dim m_HoeheZ_m As Decimal
 	Dim m_Ballastierungstierung As IBallastierung
