@@ -613,6 +613,11 @@ Module ModPVscout
         ' page choice does; the two were attached by nobody, so Vorschau and Drucken did nothing
         Add_eventStarteProjektAusdruck(p_frmMain, New FrmMain.eventStarteProjektAusdruckEventHandler(AddressOf g_dlgMain_eventStartProjektAusdruck))
         Add_eventDatumsTypFuerAusdruckeChanged(p_frmMain, New FrmMain.eventDatumsTypFuerAusdruckeChangedEventHandler(AddressOf g_dlgMain_DatumsTypFuerAusdruckeChanged))
+        ' the print choice page's buttons for the roof notes and the own pages open their dialogs (ModPVscout.58), and its
+        ' shading check answers the shading print's switch; the three were attached by nobody
+        Add_eventStarteDachNotizen(p_frmMain, New FrmMain.eventStarteDachNotizenEventHandler(AddressOf g_dlgMain_StarteDachNotizen))
+        Add_eventStarteEigeneSeiten(p_frmMain, New FrmMain.eventStarteEigeneSeitenEventHandler(AddressOf g_dlgMain_StarteEigeneSeiten))
+        Add_testeSchatten(p_frmMain, New FrmMain.testeSchattenEventHandler(AddressOf g_dlgMain_SchattenVorhanden))
         Add_eventStarteSchnellauslegungsAusdruck(p_frmMain, New FrmMain.eventStarteSchnellauslegungsAusdruckEventHandler(AddressOf g_dlgMain_eventStarteSchnellauslegungsAusdruck))
         Add_eventSetMulitpageAnzahl(p_frmMain, New FrmMain.eventSetMulitpageAnzahlEventHandler(AddressOf g_dlgMain_eventSetMulitpageAnzahl))
         Add_eventStarteAngebotstext(p_frmMain, New FrmMain.eventStarteAngebotstextEventHandler(AddressOf g_dlgMain_eventStarteAngebotstext))

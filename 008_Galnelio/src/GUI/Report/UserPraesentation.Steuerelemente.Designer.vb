@@ -200,7 +200,8 @@ Namespace GUI.Report
         ''' <summary>
         ''' Legt die Steuerelemente der Seite an (kein Designer-Teil tat es, setAktiv und das Laden liefen auf Nothing):
         ''' jedes deklarierte in seiner schlichtesten Form; sichtbar stehen die Ausdruckseiten der Bereiche Auslegung,
-        ''' Dachzeichnung, Stückliste und Wirtschaftlichkeit mit ihren Handlern und die drei Druckknöpfe.
+        ''' Dachzeichnung, Stückliste und Wirtschaftlichkeit mit ihren Handlern, die drei Druckknöpfe und die Knöpfe der
+        ''' Dachnotizen und der eigenen Seiten.
         ''' </summary>
         Private Sub InitializeComponent()
             Me.Panel1 = New Galnelio.Controls.PanelWithPictureBox()
@@ -476,6 +477,16 @@ Namespace GUI.Report
             Me.buPrintToPdf.SetBounds(270, 8, 120, 26)
             AddHandler Me.buPrintToPdf.Click, AddressOf buPrintToPdf_Click
             Me.pnlDruckAktionen.Controls.Add(Me.buPrintToPdf)
+            Me.buDachNotiz.Name = "buDachNotiz"
+            Me.buDachNotiz.TextKey = "Dachnotizen"
+            Me.buDachNotiz.SetBounds(400, 8, 120, 26)
+            AddHandler Me.buDachNotiz.Click, AddressOf buDachNotiz_Click
+            Me.pnlDruckAktionen.Controls.Add(Me.buDachNotiz)
+            Me.buEigeneAusdruckseite.Name = "buEigeneAusdruckseite"
+            Me.buEigeneAusdruckseite.TextKey = "Eigene Seiten"
+            Me.buEigeneAusdruckseite.SetBounds(530, 8, 120, 26)
+            AddHandler Me.buEigeneAusdruckseite.Click, AddressOf buEigeneAusdruckseite_Click
+            Me.pnlDruckAktionen.Controls.Add(Me.buEigeneAusdruckseite)
             Me.Controls.Add(Me.panelAuswahl)
             Me.Controls.Add(Me.pnlDruckAktionen)
             Me.ResumeLayout(False)
