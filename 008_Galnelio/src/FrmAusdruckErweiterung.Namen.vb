@@ -149,10 +149,23 @@ Partial Class FrmAusdruckErweiterung
         End Get
     End Property
 
-    ''' <summary>Der Dialog des Hauptfensters p_parent (es besitzt ihn, er öffnet sich in seiner Mitte).</summary>
+    ''' <summary>Der Dialog des Hauptfensters p_parent (es besitzt ihn, er öffnet sich in seiner Mitte), mit den Bildern
+    ''' und Texten der eigenen Seiten des Projekts (init, initDaten); ein Klick auf einen Bildplatz wählt sein Bild, sein
+    ''' Knopf löscht es, OK übernimmt die Plätze in die Druckdaten, der Info-Knopf zeigt die Hilfe.</summary>
     Public Sub New(ByVal p_parent As FrmMain)
         MyBase.New(p_parent, String.Empty)
         InitializeComponent()
+        init()
+        initDaten()
+        For l_Platz As Integer = 1 To 16
+            AddHandler getPictureBoxByIndex(l_Platz).Click, AddressOf PictureBox_Click
+        Next
+        For Each l_Knopf As Galnelio.Controls.ButtonLanguage In {btnDeleteBild1, btnDeleteBild2, btnDeleteBild3, btnDeleteBild4, btnDeleteBild5, btnDeleteBild6, btnDeleteBild7, btnDeleteBild8,
+                                                                  btnDeleteBild9, btnDeleteBild10, btnDeleteBild11, btnDeleteBild12, btnDeleteBild13, btnDeleteBild14, btnDeleteBild15, btnDeleteBild16}
+            AddHandler l_Knopf.Click, AddressOf btnDelete_Click
+        Next
+        AddHandler Me.buFrmBaseOk.Click, AddressOf buFrmBaseOk_Click
+        AddHandler Me.butInfo.Click, AddressOf btnHelp_Click
     End Sub
 
     ''' <summary>Das Bild des Platzes p_index (1 bis 16), wie getPictureBoxByIndex.</summary>

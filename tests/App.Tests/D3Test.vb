@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Die Knöpfe der Druckseite (Navigation Report → Ausdruck), deren Anfragen das Hauptfenster weiterreicht und
-''' die ModPVscout.58 beantwortet: Dachnotizen öffnet den Notizdialog mit den Dächern des Projekts.
+''' die ModPVscout.58 beantwortet: Dachnotizen öffnet den Notizdialog mit den Dächern des Projekts, Eigene Seiten den
+''' Dialog der Bilder, die der Projektausdruck als eigene Seiten druckt.
 ''' </summary>
 Public Class D3Test
 
@@ -45,6 +46,43 @@ Public Class D3Test
             End Using
             Assert.Equal("Süddach", l_Gewaehlt)
             Assert.Equal("Zugang über die Leiter an der Nordseite", l_Dach.DruckDatenDachNotizen)
+        Finally
+            l_Start.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Der Knopf Eigene Seiten öffnet FrmAusdruckErweiterung; ein Bild am ersten Platz (wie es der Klick auf den Platz
+    ''' aus der Datei lädt) mit seinem Text steht nach OK in den Druckdaten der eigenen Seiten des Projekts, die
+    ''' createPrintRangeEigeneSeiten druckt. Ohne Anschluss öffnete der Knopf nichts; ohne die Handler des Dialogs
+    ''' übernahm OK nichts.
+    ''' </summary>
+    <Fact>
+    Public Sub Bild_ueber_die_Druckseite_steht_in_den_eigenen_Seiten()
+        Dim l_Start As New W18Start()
+        Dim l_Projekt As New Projekt()
+        Try
+            ModPVscout.g_projekt = l_Projekt
+            Using l_Hauptfenster As New FrmMain(), l_Seite As New GUI.Report.UserPraesentation(), l_Bild As New Drawing.Bitmap(40, 30)
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Seite.setAktiv()
+                Using l_Antwort As New Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Dialog In Application.OpenForms.OfType(Of FrmAusdruckErweiterung)().ToList()
+                                                       l_Antwort.Stop()
+                                                       finde(Of Galnelio.Controls.PictureBox)(l_Dialog, "PicGruppe1_1").Image = l_Bild
+                                                       finde(Of Galnelio.Controls.TextBox)(l_Dialog, "TboGruppe1_1").Text = "Zählerschrank"
+                                                       finde(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").PerformClick()
+                                                       If l_Dialog.Visible Then l_Dialog.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    finde(Of Galnelio.Controls.ButtonLanguage)(l_Seite, "buEigeneAusdruckseite").PerformClick()
+                End Using
+                Assert.Same(l_Bild, l_Projekt.DruckdatenEigeneSeiten.Bilderliste(0))
+                Assert.Equal("Zählerschrank", l_Projekt.DruckdatenEigeneSeiten.Bildertextliste(0))
+            End Using
         Finally
             l_Start.Dispose()
         End Try
