@@ -14,8 +14,8 @@ Public Class D3Test
 
     ''' <summary>
     ''' Der Knopf Dachnotizen der Druckseite öffnet FrmDachNotizen mit dem Dach des Projekts gewählt; die dort
-    ''' mit OK übernommene Notiz steht am Dach. Ohne den Anschluss von eventStarteDachNotizen öffnete der Knopf
-    ''' nichts, ohne initDaten blieb die Dachauswahl leer und OK legte die Notiz nirgends ab.
+    ''' mit Übernehmen übernommene Notiz steht am Dach. Ohne den Anschluss von eventStarteDachNotizen öffnete der Knopf
+    ''' nichts, ohne initDaten blieb die Dachauswahl leer und Übernehmen legte die Notiz nirgends ab.
     ''' </summary>
     <Fact>
     Public Sub Dachnotiz_ueber_die_Druckseite_steht_am_Dach()
@@ -36,8 +36,8 @@ Public Class D3Test
                                                        l_Antwort.Stop()
                                                        l_Gewaehlt = finde(Of Galnelio.Controls.ComboBoxLanguage)(l_Dialog, "comboDachauswahl").SelectedItem
                                                        finde(Of Galnelio.Controls.TextBox)(l_Dialog, "tbDachnotiz").Text = "Zugang über die Leiter an der Nordseite"
-                                                       finde(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").PerformClick()
-                                                       If l_Dialog.Visible Then l_Dialog.Close()
+                                                       finde(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buNotizUebernehmen").PerformClick()
+                                                       l_Dialog.Close()
                                                    Next
                                                End Sub
                     l_Antwort.Start()
@@ -53,7 +53,7 @@ Public Class D3Test
 
     ''' <summary>
     ''' Der Knopf Eigene Seiten öffnet FrmAusdruckErweiterung; ein Bild am ersten Platz (wie es der Klick auf den Platz
-    ''' aus der Datei lädt) mit seinem Text steht nach OK in den Druckdaten der eigenen Seiten des Projekts, die
+    ''' aus der Datei lädt) mit seinem Text steht nach OK (dem AcceptButton des Dialogs) in den Druckdaten der eigenen Seiten des Projekts, die
     ''' createPrintRangeEigeneSeiten druckt. Ohne Anschluss öffnete der Knopf nichts; ohne die Handler des Dialogs
     ''' übernahm OK nichts.
     ''' </summary>
