@@ -251,6 +251,7 @@ Partial Public Class FrmMain
         ' der Inhaltsbereich füllt den Rest.
         Me.panContentDummy = New Galnelio.Controls.Panel()
         Me.panContentDummy.Dock = DockStyle.Fill
+        AddHandler Me.panContentDummy.SizeChanged, AddressOf panContentDummy_SizeChanged
         Me.panContentDummy.Controls.Add(Me.navUserMainFrameUserContainer)
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
@@ -436,6 +437,20 @@ Partial Public Class FrmMain
     ''' <summary>Blendet die Pfeile der Unternavigation ein oder aus.</summary>
     Public Sub SetVisibleScrollSubNav(ByVal p_visible As Boolean)
         Me.panPicScroller.Visible = p_visible
+    End Sub
+
+    ''' <summary>
+    ''' Wird das Fenster größer oder kleiner, setzt die Unternavigation ihre Größe samt der gezeigten Gruppe neu
+    ''' (setSize); sonst blieb deren Band und die Beschriftung ihrer Schritte bei der alten Breite stehen.
+    ''' </summary>
+    Private Sub panContentDummy_SizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.navUserSubNavContainer.SelectedGroup Is Nothing Then Return
+        Me.navUserSubNavContainer.setSize(Me.navUserSubNavContainer.Size)
+        ' setSize zeichnet die Schritte der ersten Ebene neu; die Unterschritte des gewählten (Dachmaße) ebenso
+        If Me.navUserSubNavContainer.SelectedItem Is Nothing Then Return
+        For Each unterschritt As UserSubNavItem In Me.navUserSubNavContainer.SelectedItem.UserSubNavItems
+            unterschritt.doUpdate()
+        Next
     End Sub
 
 

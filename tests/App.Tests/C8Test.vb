@@ -31,4 +31,28 @@ Public Class C8Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Das Fenster wird breiter (auf Windows: maximiert nach dem Zeigen): die gezeigte Schrittgruppe zieht mit, ihr Band
+    ''' und die Beschriftung ihrer Schritte reichen über die ganze Breite (vorher blieben sie bei der alten Breite).
+    ''' </summary>
+    <Fact>
+    Public Sub Breiteres_Fenster_zieht_die_Schrittgruppe_mit()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Show()
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                Dim nav = hauptfenster.navUserSubNavContainer
+                Dim breiteVorher As Integer = nav.SelectedGroup.Width
+
+                hauptfenster.Width += 300
+                System.Windows.Forms.Application.DoEvents()
+
+                Assert.Equal(breiteVorher + 300, nav.SelectedGroup.BackgroundImage.Width)
+            End Using
+        End Using
+    End Sub
+
 End Class
