@@ -11,6 +11,9 @@ Public Class B5Test
     ''' </summary>
     <Fact>
     Public Sub Schritt_einer_anderen_Karte_zeigt_ihre_Unternavigation()
+        ' Der Mauszeiger steht abseits: unter Xvfb blieb das Malen beim Überfahren (RadioButtonPicture
+        ' MouseEnter, Graphics.FromImage) im vollen Lauf in libgdiplus hängen.
+        System.Windows.Forms.Cursor.Position = New System.Drawing.Point(0, 0)
         Using l_Start As New W18Start()
             ModPVscout.g_projekt = New Projekt()
             Using hauptfenster As New FrmMain()
