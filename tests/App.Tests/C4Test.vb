@@ -10,7 +10,7 @@ Imports Typ = Galnelio.Wirtschaftlichkeit.Konverter.Typ
 Public Class C4Test
 
     ''' <summary>10 kWp, 15.000 EUR, 19 % USt, ein Annuitätendarlehen über 10.000 EUR (wie W18WirtschaftlichkeitTest).</summary>
-    Private Shared Function zehnKWp() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+    Friend Shared Function zehnKWp() As Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         Dim l_Projekt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
         l_Projekt.WirtProjektdaten = New Projektdaten With {.Anlagentyp = Typ.Anlagentyp.AufGebaeude, .Anlagengroesse = 10D, .SpezJahresertrag = 950,
                                                             .InbetriebnahmeJahr = 2013, .InbetriebnahmeMonat = 1, .Nutzungsdauer = 20,

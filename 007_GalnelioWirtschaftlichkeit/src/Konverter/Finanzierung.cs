@@ -201,6 +201,14 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             break;
           }
 
+        // der feste Kredit der Finanzierung (Kredit, Finanzierung.2), neben den Krediten der Liste
+        case "Kredit":
+          {
+            this.m_Kredit = new Kredit();
+            this.m_Kredit.ReadXml(reader);
+            break;
+          }
+
         case "UmsatzsteuerZzglBeruecksichtigen":
           {
             UmsatzsteuerZzglBeruecksichtigen = Galnelio.Wirtschaftlichkeit.Helper.XML.ToBoolean(reader.ReadElementString());
@@ -264,6 +272,13 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             writer.WriteEndElement();
           }
         }
+      }
+
+      if (this.m_Kredit != null)
+      {
+        writer.WriteStartElement("Kredit");
+        this.m_Kredit.WriteXml(writer);
+        writer.WriteEndElement();
       }
     }
     #endregion IXmlSerializable_ImplementationRegion
