@@ -122,8 +122,8 @@ Partial Public Class FrmAnsprechpartner
 				' The first column shows a running number starting at 1, not the list index.
 				item = New ListViewItem(rowCount)
 				subitems = item.SubItems
-				subitems.Add(Ansprechpartner.Vorname)
 				subitems.Add(Ansprechpartner.Nachname)
+				subitems.Add(Ansprechpartner.Vorname)
 				subitems.Add(Ansprechpartner.NachnameVorname)
 				subitems.Add(Ansprechpartner.Tel)
 				subitems.Add(Ansprechpartner.Email)

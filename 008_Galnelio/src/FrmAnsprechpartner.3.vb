@@ -44,8 +44,8 @@ Partial Public Class FrmAnsprechpartner
     ''' </summary>
     ''' <returns>Ansprechpartner</returns>
     Private Function getBenutzerAnsprechpartnerVonGUI() As Ansprechpartner
-        Return New Ansprechpartner(CStr(Me.labNachName.Text), _
-                                   CStr(Me.labVorName.Text), _
+        Return New Ansprechpartner(CStr(Me.labVorName.Text), _
+                                   CStr(Me.labNachName.Text), _
                                    CStr(Me.tbFirma.Text), _
                                    CStr(Me.tbAbteilung.Text), _
                                    CStr(Me.tbPosition.Text))
@@ -65,8 +65,8 @@ Partial Public Class FrmAnsprechpartner
         ' Columns 1 to 5 map to Nachname, Vorname, Firma, Abteilung and Position, and column 0 is
         ' not read. The result is a new instance built from the row text, not an entry taken from
         ' m_AnsprechpartnerListe.
-        Return New Ansprechpartner(CStr(p_listView.SelectedItems(0).SubItems(1).Text), _
-                                   CStr(p_listView.SelectedItems(0).SubItems(2).Text), _
+        Return New Ansprechpartner(CStr(p_listView.SelectedItems(0).SubItems(2).Text), _
+                                   CStr(p_listView.SelectedItems(0).SubItems(1).Text), _
                                    CStr(p_listView.SelectedItems(0).SubItems(3).Text), _
                                    CStr(p_listView.SelectedItems(0).SubItems(4).Text), _
                                    CStr(p_listView.SelectedItems(0).SubItems(5).Text))
