@@ -226,7 +226,7 @@ Partial Public Class UserRoofComplete
 
         setModulElementOpTransparent()
 
-        Me.RoofElemente1.Refresh()
+        Me.RoofElemente1.AktualisiereAnzeige()
     End Sub
 
     Public Overloads Function getPVModulBildHochkant(ByVal p_Zellmaterial As Galnelio.Typ.Zellenmaterial, ByVal p_Zelltechnologie As Galnelio.Typ.Zellen) As Bitmap
