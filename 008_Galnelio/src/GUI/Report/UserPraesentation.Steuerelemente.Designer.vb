@@ -462,31 +462,11 @@ Namespace GUI.Report
             Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitLiqiditaetsplan, "cbWirtschaftlichkeitLiqiditaetsplan", "Liquiditätsplan", 68, AddressOf cbWirtschaftlichkeitLiqiditaetsplan_CheckedChanged)
             Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitErfolgsplan, "cbWirtschaftlichkeitErfolgsplan", "Erfolgsplan", 92, AddressOf cbWirtschaftlichkeitErfolgsplan_CheckedChanged)
             Me.legeAuswahlAn(Me.grpWirtschaftlichkeit, Me.cbWirtschaftlichkeitDiagramme, "cbWirtschaftlichkeitDiagramme", "Diagramme", 116, AddressOf cbWirtschaftlichkeitDiagramme_CheckedChanged)
-            Me.buPrintPreview.Name = "buPrintPreview"
-            Me.buPrintPreview.TextKey = "Vorschau"
-            Me.buPrintPreview.SetBounds(10, 8, 120, 26)
-            AddHandler Me.buPrintPreview.Click, AddressOf buPrintPreview_Click
-            Me.pnlDruckAktionen.Controls.Add(Me.buPrintPreview)
-            Me.buPrint.Name = "buPrint"
-            Me.buPrint.TextKey = "Drucken"
-            Me.buPrint.SetBounds(140, 8, 120, 26)
-            AddHandler Me.buPrint.Click, AddressOf buPrint_Click
-            Me.pnlDruckAktionen.Controls.Add(Me.buPrint)
-            Me.buPrintToPdf.Name = "buPrintToPdf"
-            Me.buPrintToPdf.TextKey = "PDF"
-            Me.buPrintToPdf.SetBounds(270, 8, 120, 26)
-            AddHandler Me.buPrintToPdf.Click, AddressOf buPrintToPdf_Click
-            Me.pnlDruckAktionen.Controls.Add(Me.buPrintToPdf)
-            Me.buDachNotiz.Name = "buDachNotiz"
-            Me.buDachNotiz.TextKey = "Dachnotizen"
-            Me.buDachNotiz.SetBounds(400, 8, 120, 26)
-            AddHandler Me.buDachNotiz.Click, AddressOf buDachNotiz_Click
-            Me.pnlDruckAktionen.Controls.Add(Me.buDachNotiz)
-            Me.buEigeneAusdruckseite.Name = "buEigeneAusdruckseite"
-            Me.buEigeneAusdruckseite.TextKey = "Eigene Seiten"
-            Me.buEigeneAusdruckseite.SetBounds(530, 8, 120, 26)
-            AddHandler Me.buEigeneAusdruckseite.Click, AddressOf buEigeneAusdruckseite_Click
-            Me.pnlDruckAktionen.Controls.Add(Me.buEigeneAusdruckseite)
+            Me.legeAktionAn(Me.buPrintPreview, "buPrintPreview", "Vorschau", 10, AddressOf buPrintPreview_Click)
+            Me.legeAktionAn(Me.buPrint, "buPrint", "Drucken", 140, AddressOf buPrint_Click)
+            Me.legeAktionAn(Me.buPrintToPdf, "buPrintToPdf", "PDF", 270, AddressOf buPrintToPdf_Click)
+            Me.legeAktionAn(Me.buDachNotiz, "buDachNotiz", "Dachnotizen", 400, AddressOf buDachNotiz_Click)
+            Me.legeAktionAn(Me.buEigeneAusdruckseite, "buEigeneAusdruckseite", "Eigene Seiten", 530, AddressOf buEigeneAusdruckseite_Click)
             Me.Controls.Add(Me.panelAuswahl)
             Me.Controls.Add(Me.pnlDruckAktionen)
             Me.ResumeLayout(False)
@@ -497,6 +477,15 @@ Namespace GUI.Report
             p_num.Enabled = False
             AddHandler p_num.ValueChanged, p_handler
             p_num.Value = 1
+        End Sub
+
+        ''' <summary>Ein Knopf der Aktionsleiste pnlDruckAktionen mit seinem Handler.</summary>
+        Private Sub legeAktionAn(ByVal p_bu As Galnelio.Controls.ButtonLanguage, ByVal p_name As String, ByVal p_text As String, ByVal p_x As Integer, ByVal p_handler As Galnelio.Controls.ButtonLanguage.ClickEventHandler)
+            p_bu.Name = p_name
+            p_bu.TextKey = p_text
+            p_bu.SetBounds(p_x, 8, 120, 26)
+            AddHandler p_bu.Click, p_handler
+            Me.pnlDruckAktionen.Controls.Add(p_bu)
         End Sub
 
         ''' <summary>Ein Rahmen eines Bereichs auf panelAuswahl.</summary>
