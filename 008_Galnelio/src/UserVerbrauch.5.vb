@@ -61,45 +61,45 @@ Partial Public Class UserVerbrauch
 
         btnHinzufuegen.Enabled = False
         Me.SpaltenLastgangsWerte_LiveUpdate(False)
-        Lastgang_Aktualisieren(Nothing, e)
+        refreshLastgang(Nothing, e)
 
         ' The type is matched by its translated display text, so the combo items must be the
         ' localized names of the LastgangTyp values. Text matching neither leaves the layout as it
         ' was.
         If _language.Language.GetItemText(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Standard.ToString()) = comboLastgangTyp.Text Then
             ' Standard-Lastgang
-            pnlStandardlastprofil.BringToFront()
+            panLastStandard.BringToFront()
             If m_Lastgang IsNot Nothing Then
                 btnHinzufuegen.Enabled = True
             End If
             Me.SpaltenLastgangsWerte_LiveUpdate(True)
             pnlSummenlastgang.Visible = False
-            pnlOptionen.Location = New Point(590, 25)
-            txtJahresverbrauch.Location = New Point(23, 75)
+            panQuoten.Location = New Point(590, 25)
+            tbGesamtverbauchJahr.Location = New Point(23, 75)
             btnHinzufuegen.Location = New Point(3, 100)
             tlpLP_GridProfile.Location = New Point(22, 148)
-            pnlLastgangDiagramm.Location = New Point(590, 148)
+            panDiagrammLastgang.Location = New Point(590, 148)
         ElseIf _language.Language.GetItemText(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Summenlastgang_Tagesprofile.ToString()) = comboLastgangTyp.Text Then
             ' Summenlastgang
             pnlSummenlastgang.BringToFront()
             btnHinzufuegen.Enabled = True
             Me.SpaltenLastgangsWerte_LiveUpdate(True)
-            pnlOptionen.Location = New Point(590, 25)
-            txtJahresverbrauch.Location = New Point(23, 75)
+            panQuoten.Location = New Point(590, 25)
+            tbGesamtverbauchJahr.Location = New Point(23, 75)
             btnHinzufuegen.Location = New Point(3, 100)
             tlpLP_GridProfile.Location = New Point(22, 148)
-            pnlLastgangDiagramm.Location = New Point(590, 148)
+            panDiagrammLastgang.Location = New Point(590, 148)
         End If
 
         btnEntfernen.Enabled = btnHinzufuegen.Enabled
         ' Annual consumption is read-only whenever the add button is enabled, and the remove
         ' button follows the add button.
-        txtJahresverbrauch.ReadOnly = btnHinzufuegen.Enabled
+        tbGesamtverbauchJahr.ReadOnly = btnHinzufuegen.Enabled
 
         If Not _init Then
             ' Without confirmation, the redraw still runs when the annual consumption is zero or
             ' negative.
-            If _userConfirmed OrElse CDec(txtJahresverbrauch.Text) <= 0 Then
+            If _userConfirmed OrElse CDec(tbGesamtverbauchJahr.Text) <= 0 Then
                 ' Lastgang neu anzeigen
                 Me.Lastgang_Anzeigen(True)
                 ' Optionen anpassen
@@ -110,8 +110,8 @@ Partial Public Class UserVerbrauch
 
         ' These controls are raised after the active panel, so they stay on top of it.
         btnHinzufuegen.BringToFront()
-        txtJahresverbrauch.BringToFront()
-        pnlLastgangDiagramm.BringToFront()
+        tbGesamtverbauchJahr.BringToFront()
+        panDiagrammLastgang.BringToFront()
         tlpLP_GridProfile.BringToFront()
 
         ' The stored index is what a cancelled change is reverted to. It also means reselecting

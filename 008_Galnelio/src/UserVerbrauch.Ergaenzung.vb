@@ -129,4 +129,67 @@ Partial Public Class UserVerbrauch
         Return System.Windows.Forms.Application.CurrentCulture.TwoLetterISOLanguageName = "de"
     End Function
 
+    ' Written from its callers (UserVerbrauch.5: the year-view button, the day picker and its day
+    ' buttons, a change of the curve type): the load curve chosen (getSelectedLastgang) in the
+    ' chart, over the year (p_Jahr) or only on the day of dtpLastgangTag; without one the chart
+    ' stays as it is.
+    Private Sub Lastgang_Anzeigen(ByVal p_Jahr As Boolean)
+        Dim l_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data = getSelectedLastgang()
+        If l_Lastgang Is Nothing OrElse l_Lastgang.Werte Is Nothing Then Return
+        If p_Jahr Then
+            zeigeLastgang(l_Lastgang)
+            Return
+        End If
+        Dim l_Tag As Date = Me.dtpLastgangTag.Value.Date
+        Dim l_Werte = l_Lastgang.Werte.Where(Function(w) w.Zeitpunkt.Date = l_Tag).ToArray()
+        Dim l_Zeitpunkte As DateTime() = l_Werte.Select(Function(w) w.Zeitpunkt).ToArray()
+        fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), False)
+    End Sub
+
+    ' Written from its caller (UserVerbrauch.5, after the curve of a new type is shown): the options
+    ' of the page (panQuoten) follow the choice between the self-consumption ratio and its value,
+    ' as rdbEigenverbrauchsquote_CheckedChanged sets them.
+    Private Sub Optionen_Anpassen()
+        rdbEigenverbrauchsquote_CheckedChanged(Me.rdbEigenverbrauchsquote, EventArgs.Empty)
+    End Sub
+
+    ' Written from its caller (UserVerbrauch.5: off while the curve type changes, on once the panel
+    ' of the new type is in front): the value columns of the load-curve grid (tlpLP_GridProfile)
+    ' follow their changes at once, or wait until switched on again.
+    Private Sub SpaltenLastgangsWerte_LiveUpdate(ByVal p_An As Boolean)
+        If p_An Then
+            Me.tlpLP_GridProfile.ResumeLayout(True)
+        Else
+            Me.tlpLP_GridProfile.SuspendLayout()
+        End If
+    End Sub
+
+    ' Written from its caller (btnHelp_Lastprofil_Click, UserVerbrauch.5): the help on the page's
+    ' content is its quicktip, toggled under the page's name as the other help buttons toggle theirs
+    ' (btnHelp_AkkuBeachten_Click).
+    Private Sub ShowContentHilfe(ByVal p_Seite As System.Windows.Forms.Control, ByVal sender As Object, ByVal e As EventArgs)
+        Galnelio.Controls.Quicktip.EventHandling.toogleSub(sender, e, p_Seite.Name, False, True)
+    End Sub
+
+    ' Written from its callers (UserVerbrauch.5): the page's language object; the text of a list
+    ' item or a message is the text of its key in the language set, as a ComboBoxItemLanguage shows
+    ' its key, so that the chosen curve type is found by its text.
+    Private ReadOnly _language As New SeitenSprache()
+
+    Private NotInheritable Class SeitenSprache
+        Public ReadOnly Property Language As SeitenSprache
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Function GetItemText(ByVal p_TextKey As String) As String
+            Return Global.PVscout.Sprache.Sprache.getText(p_TextKey)
+        End Function
+
+        Public Function GetMessageText(ByVal p_TextKey As String) As String
+            Return Global.PVscout.Sprache.Sprache.getText(p_TextKey)
+        End Function
+    End Class
+
 End Class

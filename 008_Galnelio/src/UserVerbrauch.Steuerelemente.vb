@@ -50,4 +50,16 @@ Partial Public Class UserVerbrauch
     Friend WithEvents rbWithAkku As Galnelio.Controls.RadioButton.RadioButtonLanguage
     Friend WithEvents cbScaleMax As Galnelio.Controls.CheckBoxLanguage
 
+    ''' <summary>
+    ''' Die Steuerelemente der Lastgangtypen-Umschaltung (UserVerbrauch.5), die kein Designer-Teil anlegt:
+    ''' die Fläche des Summenlastgangs, das Raster der Lastgangwerte, der Wert des Eigenverbrauchs und
+    ''' die Knöpfe zum Hinzufügen und Entfernen eines Lastgangs. Nichts zeigt die Umschaltung (ihr
+    ''' Handler ist nicht verdrahtet); sie entstehen leer, ohne Platz auf der Seite.
+    ''' </summary>
+    Friend WithEvents pnlSummenlastgang As New Galnelio.Controls.Panel()
+    Friend WithEvents tlpLP_GridProfile As New System.Windows.Forms.TableLayoutPanel()
+    Friend WithEvents txtEigenverbrauch As New Galnelio.Controls.NumericUpDown()
+    Friend WithEvents btnHinzufuegen As New Galnelio.Controls.ButtonLanguage()
+    Friend WithEvents btnEntfernen As New Galnelio.Controls.ButtonLanguage()
+
 End Class
