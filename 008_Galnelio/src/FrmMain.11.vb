@@ -12,7 +12,7 @@ Partial Class FrmMain
         ' back is used as the company settings from here on.
         RaiseEvent initFirmenEinstellung(Me, EventArgs.Empty, einstellungen)
         m_FirmenEinstellungen = einstellungen
-        Me.m_Projekt.FirmenEinstellungen = m_FirmenEinstellungen
+        Me.Projekt.FirmenEinstellungen = m_FirmenEinstellungen
         Me.pnlAllgemein.Logo = m_FirmenEinstellungen.Logo
         Me.PnlMain2.Firmenfarbe = m_FirmenEinstellungen.Firmenfarbe
         m_FirmenEinstellungen.Adresse.Laden()

@@ -60,7 +60,7 @@ Partial Public Class FrmMain
             End If
         End If
         ' Administration is only shown in the full version.
-        If LizenzPruefung.IstVollversion() Then
+        If LizenzInfo.IstVollversion() Then
             Me.mnuAdministration.Visible = True
         Else
             Me.mnuAdministration.Visible = False
@@ -193,7 +193,7 @@ Partial Public Class FrmMain
         ModPVscout.g_SettingsApplication.Kultur = Uebersetzung.AktuelleKultur
         ModPVscout.g_SettingsApplication.Save()
 
-        Me.uebersetzeFormular(True)
+        Me.setzeSprache(True)
 
         ' The status label is only retranslated while a project with an Auslegung is open.
         If Me.Projekt IsNot Nothing AndAlso Me.Projekt.Auslegung IsNot Nothing Then

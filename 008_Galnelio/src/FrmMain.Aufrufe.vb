@@ -425,6 +425,11 @@ Partial Public Class FrmMain
         Me.UsrStatusmonitore.Visible = True
     End Sub
 
+    ''' <summary>Skaliert das Fenster mit seinen Steuerelementen (FrmMain.11, mit der Skalierung der Anzeige).</summary>
+    Private Sub Skalieren(ByVal p_FaktorX As Single, ByVal p_FaktorY As Single)
+        Me.Scale(New SizeF(p_FaktorX, p_FaktorY))
+    End Sub
+
 #End Region
 
 #Region "Navigation und Projekt"

@@ -117,4 +117,7 @@ Partial Public Class FrmMain
     Friend WithEvents mnuExport As New Galnelio.Controls.Menue.ToolStripMenuItemLanguage
     Friend WithEvents mnuSeparatorExtras As New System.Windows.Forms.ToolStripSeparator
 
+    ' Die Statuszeile des Projekts, die LanguageChangedPVscout20Design (FrmMain.16) übersetzt.
+    Friend WithEvents StatusLabelProjekt As New Galnelio.Controls.ToolStripStatusLabel
+
 End Class

@@ -542,4 +542,7 @@ Partial Public Class Projekt
         End Get
     End Property
 
+    ''' <summary>Die Firmeneinstellungen, die das Hauptfenster dem Projekt gibt (FrmMain.11 initializitions).</summary>
+    Public Property FirmenEinstellungen As FirmenEinstellungen
+
 End Class

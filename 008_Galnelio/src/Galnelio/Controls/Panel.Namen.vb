@@ -23,6 +23,13 @@ Namespace Galnelio.Controls
             End Get
         End Property
 
+        ''' <summary>Das Firmenlogo und die Firmenfarbe, die das Hauptfenster dem Bereich gibt (FrmMain.11 initializitions); gehalten.</summary>
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Logo As System.Drawing.Image
+
+        <System.ComponentModel.Browsable(False)> _
+        Public Property Firmenfarbe As System.Drawing.Color
+
     End Class
 
 End Namespace

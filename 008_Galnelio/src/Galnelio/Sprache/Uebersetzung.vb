@@ -42,5 +42,32 @@ Namespace Galnelio.Sprache
             End Set
         End Property
 
+        ''' <summary>
+        ''' Die Übersetzung ohne Bereich, über die das Sprachmenü nach den Sprachdateien fragt
+        ''' (FrmMain.16 buildLanguageMenuePVscout20Design).
+        ''' </summary>
+        Public Shared ReadOnly Property Instance As New Uebersetzung(String.Empty)
+
+        ''' <summary>Die Endung einer Sprachdatei hinter dem Namen ihrer Kultur ("de-DE.xml").</summary>
+        Public ReadOnly Property Dateiendung As String = ".xml"
+
+        ''' <summary>
+        ''' Die Sprachdateien, eine je Sprache, in der das Programm Texte hat (Sprache.getCultureInfos,
+        ''' die auch das Sprachmenü des Fensters anbietet): der Name der Kultur mit der Dateiendung.
+        ''' </summary>
+        Public Function GetSprachdateien() As String()
+            Return Sprache.getCultureInfos().Select(Function(c) c.Name & Dateiendung).ToArray()
+        End Function
+
+        ''' <summary>
+        ''' Vor einem Sprachwechsel (FrmMain.16): die Texte der verlassenen Kultur p_Kultur bleiben, wie
+        ''' setText sie eingetragen hat (das Programm schreibt keine Sprachdateien); ihr Name wird als die
+        ''' vor dem Wechsel eingestellte Kultur gehalten (Sprache.LastCultureInfo), in der Converter noch
+        ''' eingegebene Zahlen liest.
+        ''' </summary>
+        Public Shared Sub SpeichereTexte(ByVal p_Kultur As String)
+            Sprache.LastCultureInfo = p_Kultur
+        End Sub
+
     End Class
 End Namespace

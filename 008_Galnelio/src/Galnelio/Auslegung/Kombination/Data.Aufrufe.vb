@@ -94,6 +94,9 @@ Namespace Galnelio.Auslegung.Kombination
             Return 0
         End Function
 
+        ''' <summary>Geschrieben nach dem Aufrufer (FrmMain.16): die Bezeichnung der Auslegung, die die Statuszeile des Projekts zeigt.</summary>
+        Public Property Bezeichnung As String
+
     End Class
 
 End Namespace
