@@ -19,7 +19,7 @@ Partial Public Class UserGestellsystemCalnovia
         ' path returns before the selection is restored, so no item is selected.
         If p_PVModul Is Nothing OrElse PVModulrahmen.UNBEKANNT = p_PVModul.Rahmentyp OrElse
            p_PVModul.Rahmentyp Is Nothing Then
-            For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getAlleKlemmsysteme()
+            For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsysteme()
                 comboModulKlemmen.Items.Add(klemme)
             Next
             Exit Sub
@@ -29,18 +29,18 @@ Partial Public Class UserGestellsystemCalnovia
         If CType(comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(
                PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) AndAlso
            CType(comboHakenVariante.SelectedItem, Calnovia.Artikel.Haken).istKlickTop Then
-            For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlickTopKlemmsysteme()
+            For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeSingleFixH()
                 comboModulKlemmen.Items.Add(klemme)
             Next
         Else
             If PVModulrahmen.RAHMEN = p_PVModul.Rahmentyp Then
-                For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeFuerRahmenmodule()
+                For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmen()
                     comboModulKlemmen.Items.Add(klemme)
                 Next
             End If
             ' An empty frame type name is treated like a frameless module.
             If p_PVModul.Rahmentyp = PVModulrahmen.RAHMENLOS OrElse p_PVModul.Rahmentyp.ToString() = "" Then
-                For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeFuerRahmenloseModule()
+                For Each klemme As Calnovia.Typ.Klemmsystem In Calnovia.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
                     comboModulKlemmen.Items.Add(klemme)
                 Next
             End If
@@ -58,7 +58,7 @@ Partial Public Class UserGestellsystemCalnovia
     End Sub
 
     Private Sub initHolzschrauben()
-        lblHolzschrauben.Items.Clear()
+        comboHolzschrauben.Items.Clear()
         Dim holzschrauben As List(Of Calnovia.Artikel.Schraube) = ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()
 
         For Each holzschraube As Calnovia.Artikel.Schraube In holzschrauben
@@ -66,7 +66,7 @@ Partial Public Class UserGestellsystemCalnovia
             If holzschraube IsNot Nothing AndAlso
                holzschraube.Schraubentyp = Calnovia.Artikel.Schraube.enumSchraubenTyp.HolzSchraube AndAlso
                holzschraube.Aktiv Then
-                lblHolzschrauben.Items.Add(holzschraube)
+                comboHolzschrauben.Items.Add(holzschraube)
             End If
         Next
     End Sub
@@ -92,7 +92,7 @@ Partial Public Class UserGestellsystemCalnovia
                 txtEndklemmenHoehe.Text = CStr(modulklemmentyp.getKlemmhoehe)
             End If
         Catch ex As Exception
-            MeldungsKlasse.Add(My.Resources.prs_titel_UserGestellsystemCalnovia_Fehler + " " + ex.Message + "." +
+            Galnelio.Log.Log.Add(My.Resources.prs_titel_UserGestellsystemCalnovia_Fehler + " " + ex.Message + "." +
                                ex.StackTrace)
             pnlModulMittelklemmen.Visible = False
             txtMittelklemmenHoehe.Enabled = False
@@ -114,7 +114,7 @@ Partial Public Class UserGestellsystemCalnovia
                 pnlBild_TraegerProfilArt.Visible = True
             End If
         Catch ex As Exception
-            MeldungsKlasse.Add(My.Resources.prs_titel_UserGestellsystemCalnovia_Fehler + " " + ex.Message + "." +
+            Galnelio.Log.Log.Add(My.Resources.prs_titel_UserGestellsystemCalnovia_Fehler + " " + ex.Message + "." +
                                ex.StackTrace)
             pnlBild_TraegerProfilArt.Visible = False
             Exit Sub
@@ -124,11 +124,11 @@ Partial Public Class UserGestellsystemCalnovia
     Private Sub cbHolzschrauben_CheckedChanged(sender As Object, e As EventArgs)
         Select Case cbHolzschrauben.Checked
             Case True
-                lblHolzschrauben.Enabled = True
+                comboHolzschrauben.Enabled = True
                 ' The screw image stays hidden whether the box is checked or not.
                 pnlBild_Holzschrauben.Visible = False
             Case False
-                lblHolzschrauben.Enabled = False
+                comboHolzschrauben.Enabled = False
                 pnlBild_Holzschrauben.Visible = False
         End Select
     End Sub

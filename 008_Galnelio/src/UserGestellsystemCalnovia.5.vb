@@ -21,7 +21,7 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
             OnUserControlChanged(Me)
 
             ' Modultyp auslesen
-            Call Me.setModul(Galnelio.Druck.arbeitsbereich_druckbild1.actual_modul07.Modul)
+            Call Me.setModul(Me.Parent.PVModul)
 
             ' Reset the rail controls before branching, so a lock or hidden picture left by the
             ' previous hook does not carry over; this reset also applies when no system type is

@@ -24,4 +24,19 @@ Partial Class UserGestellsystemCalnovia
         Me.Size = New System.Drawing.Size(653, 365)
     End Sub
 
+    ''' <summary>Die Auswahl auf der Seite hat sich geändert (comboDachhaken_SelectedIndexChanged meldet es).</summary>
+    Public Event UserControlChanged(ByVal p_Sender As Object)
+
+    Protected Sub OnUserControlChanged(ByVal p_Sender As Object)
+        RaiseEvent UserControlChanged(p_Sender)
+    End Sub
+
+    ''' <summary>
+    ''' Übernimmt das Modul des Fensters (comboDachhaken_SelectedIndexChanged: "Modultyp auslesen"):
+    ''' die Modulklemmen richten sich nach seinem Rahmen (initKlemmen).
+    ''' </summary>
+    Private Sub setModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
+        Me.initKlemmen(p_PVModul)
+    End Sub
+
 End Class

@@ -29,5 +29,22 @@ Namespace Calnovia.Artikel
             Return String.Join(",", eindeckungen)
         End Function
 
+        ''' <summary>
+        ''' Aus den Aufrufern geschrieben (UserGestellsystemCalnovia.4, initKlemmen): ein Haken mit der
+        ''' KlickTop-Variante (KlickTopVariante, wie ihn getHakenVarianten in die Variantenliste nimmt).
+        ''' </summary>
+        Public Function istKlickTop() As Boolean
+            Return Me.KlickTopVariante = Variante.KlickTop
+        End Function
+
+        ''' <summary>
+        ''' Aus den Aufrufern geschrieben (UserGestellsystemCalnovia.5, comboDachhaken_SelectedIndexChanged):
+        ''' was der Haken für die Schiene erlaubt: die 4-m-Schiene, keine Schiene, oder eine Schiene, die
+        ''' nicht gewählt werden kann. Die Haken der Datenbank tragen diese Angaben nicht; ungesetzt gilt False.
+        ''' </summary>
+        Public Property Mit4MeterSchiene As Boolean
+        Public Property OhneSchiene As Boolean
+        Public Property SchieneNichtWaehlbar As Boolean
+
     End Class
 End Namespace

@@ -34,6 +34,13 @@ Namespace My.Resources
             End Get
         End Property
 
+        ' Geschrieben nach den Aufrufern (UserGestellsystemCalnovia.4): Titel der Fehlermeldung der Calnovia-Auswahl.
+        Friend ReadOnly Property prs_titel_UserGestellsystemCalnovia_Fehler() As String
+            Get
+                Return ResourceManager.GetString("prs_titel_UserGestellsystemCalnovia_Fehler", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property GestellsystemArt_unbekannt() As String
             Get
                 Return ResourceManager.GetString("GestellsystemArt_unbekannt", resourceCulture)
