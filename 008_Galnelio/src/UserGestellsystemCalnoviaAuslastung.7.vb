@@ -164,9 +164,9 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
     ' Haken_Schnittstelle gets True only for CALNOVIA_SINGLEFIX.
     If DirectCast(Me.comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX Then
-      Me.Haken_Schnittstelle(True)
+      Me.SingleFixAnsichtSetzen(True)
     Else
-      Me.Haken_Schnittstelle(False)
+      Me.SingleFixAnsichtSetzen(False)
     End If
   End Sub
 
@@ -178,9 +178,9 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
     AddHandler Me.comboHakenVariante.SelectedIndexChanged, AddressOf comboHakenVariante_SelectedIndexChanged
 
     If DirectCast(Me.comboGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX Then
-      Me.Haken_Schnittstelle(True)
+      Me.SingleFixAnsichtSetzen(True)
     Else
-      Me.Haken_Schnittstelle(False)
+      Me.SingleFixAnsichtSetzen(False)
     End If
   End Sub
 
