@@ -3367,4 +3367,16 @@ Partial Public Class RoofElemente
         End Sub
     End Class
 
+    ''' <summary>Die Eckpunkte des Dachs (mm, Zeichnung), für die Maße der Dachfläche (UserRoofComplete.Dachflaeche).</summary>
+    Friend Function getDachpunkte_mm() As List(Of PointF)
+        Dim punkte As New List(Of PointF)
+        If m_RoofpointsControls IsNot Nothing Then
+            For Each punkt As Controls.Roofpoint In m_RoofpointsControls
+                punkte.Add(punkt.positionInMM)
+            Next
+        End If
+        Return punkte
+    End Function
+
 End Class
+

@@ -621,4 +621,36 @@ Partial Public Class UserRoofComplete
     End Function
 #End Region
 
+    ''' <summary>
+    ''' Die Maße der Dachfläche als Trapez (geschrieben nach PVscout.BaseGestellsystem.Calnovia.5, das die Rand-
+    ''' und Eckzonen eines Trapezdachs prüft), aus den Eckpunkten des Dachs (RoofElemente1, mm).
+    ''' </summary>
+    Public ReadOnly Property Dachflaeche As Dachflaechenmasse
+        Get
+            Return New Dachflaechenmasse(Me.RoofElemente1.getDachpunkte_mm(), Me.RoofElemente1.RoofTop_mm, Me.RoofElemente1.RoofBottom_mm)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Unterkante (Traufe: die Eckpunkte mit dem größten Y der Zeichnung) und Oberkante (kleinstes Y) des
+    ''' Dachs, seine Höhe dazwischen und der Versatz der Oberkante gegen die Unterkante nach rechts (mm).
+    ''' </summary>
+    Public Class Dachflaechenmasse
+        Public ReadOnly Property BreiteUnten_mm As Double
+        Public ReadOnly Property BreiteOben_mm As Double
+        Public ReadOnly Property Hoehe_mm As Double
+        Public ReadOnly Property Versatz_mm As Double
+
+        Public Sub New(ByVal p_Punkte As List(Of PointF), ByVal p_Oben_mm As Single, ByVal p_Unten_mm As Single)
+            ' RoofTop_mm ist auf ganze mm gerundet, daher der Spielraum von 1 mm.
+            Dim unten As List(Of Double) = p_Punkte.Where(Function(p) Math.Abs(p.Y - p_Unten_mm) < 1).Select(Function(p) CDbl(p.X)).ToList()
+            Dim oben As List(Of Double) = p_Punkte.Where(Function(p) Math.Abs(p.Y - p_Oben_mm) < 1).Select(Function(p) CDbl(p.X)).ToList()
+            Hoehe_mm = p_Unten_mm - p_Oben_mm
+            If unten.Count > 0 Then BreiteUnten_mm = unten.Max() - unten.Min()
+            If oben.Count > 0 Then BreiteOben_mm = oben.Max() - oben.Min()
+            If unten.Count > 0 AndAlso oben.Count > 0 Then Versatz_mm = oben.Min() - unten.Min()
+        End Sub
+    End Class
+
 End Class
+

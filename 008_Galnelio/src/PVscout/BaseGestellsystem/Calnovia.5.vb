@@ -187,8 +187,8 @@ Partial Public Class Calnovia
         ElseIf istZweilagig() Then
             If p_DDZ.getGrundTraegerSchienen() IsNot Nothing Then
                 If p_DDZ.getGrundTraegerSchienen().Count > 0 Then
-                    listeSchienen = getListeSchienenGraphicsPath(p_DDZ.getGrundTraegerSchienenGraphicsPath(-1))
-                    listeProfile = getListeSchienenGraphicsPath(p_DDZ.getGrundTraegerProfileGraphicsPath(-1))
+                    listeSchienen = getListeSchienenGraphicsPath(p_DDZ.getSchienenEckpunkteVonLinksUnten_m(-1))
+                    listeProfile = getListeSchienenGraphicsPath(p_DDZ.getSchienenZugesaegtEckpunkteVonLinksUnten_m(-1))
                     Return getListeProfilverbindeLaengsGraphicsPath(listeSchienen.ToArray(), listeProfile.ToArray(), Nothing, Nothing).Count
                 End If
             End If
@@ -208,9 +208,9 @@ Partial Public Class Calnovia
 
         If p_DDZ.getModulTraegerSchienen() IsNot Nothing Then
             If p_DDZ.getModulTraegerSchienen().Count > 0 Then
-                listeModulSchienen = getListeQuerschienenGraphicsPath(p_DDZ.getModulTraegerSchienenGraphicsPath(-1))
-                listeModulProfile = getListeQuerschienenGraphicsPath(p_DDZ.getModulTraegerProfileGraphicsPath(-1))
-                listeGrundProfile = getListeSchienenGraphicsPath(p_DDZ.getGrundTraegerProfileGraphicsPath(-1))
+                listeModulSchienen = getListeQuerschienenGraphicsPath(p_DDZ.getQuerSchienenEckpunkteVonLinksUnten_m(-1))
+                listeModulProfile = getListeQuerschienenGraphicsPath(p_DDZ.getQuerschienenZugesaegtEckpunkteVonLinksUnten_m(-1))
+                listeGrundProfile = getListeSchienenGraphicsPath(p_DDZ.getSchienenZugesaegtEckpunkteVonLinksUnten_m(-1))
                 anzahlVerbinder = getListeProfilverbinderQuerGraphicsPath(listeModulSchienen.ToArray(), listeModulProfile.ToArray(), listeGrundProfile.ToArray(), Nothing, Nothing).Count
                 Return anzahlVerbinder
             End If
@@ -227,8 +227,8 @@ Partial Public Class Calnovia
 
         If p_DDZ.getModulTraegerSchienen() IsNot Nothing Then
             If p_DDZ.getModulTraegerSchienen().Count > 0 Then
-                listeSchienen = getListeSchienenGraphicsPath(p_DDZ.getModulTraegerSchienenGraphicsPath(-1))
-                listeProfile = getListeSchienenGraphicsPath(p_DDZ.getModulTraegerProfileGraphicsPath(-1))
+                listeSchienen = getListeSchienenGraphicsPath(p_DDZ.getQuerSchienenEckpunkteVonLinksUnten_m(-1))
+                listeProfile = getListeSchienenGraphicsPath(p_DDZ.getQuerschienenZugesaegtEckpunkteVonLinksUnten_m(-1))
                 anzahlVerbinder = getListeProfilverbindeLaengsGraphicsPath(listeSchienen.ToArray(), listeProfile.ToArray(), Nothing, Nothing).Count
                 Return anzahlVerbinder
             End If
