@@ -15,6 +15,8 @@ Partial Public Class UserStoerobjekt
     Friend WithEvents tbstoerobjekt10_UEberstand_laenge As Galnelio.Controls.TextBoxDescValueUnitLanguage
     ''' <summary>Überstand d (m); jede Art setzt ihn auf 0.</summary>
     Friend WithEvents tbstoerobjekt8_Aufstaenderung_Hoehe As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    ''' <summary>Der Hinweis zu den Dachhaken über Panel1 (UserStoerobjekt.4, initRegisterkarten); ohne Text leer.</summary>
+    Friend WithEvents lbldachhaeken As Galnelio.Controls.LabelLanguage
 
     Private Sub InitializeComponent()
         Me.labStoerobjektTitel = New Galnelio.Controls.LabelLanguage() With {.Location = New System.Drawing.Point(10, 5), .Size = New System.Drawing.Size(540, 20)}
@@ -39,11 +41,12 @@ Partial Public Class UserStoerobjekt
         Me.labStartpointY.Value = 1D
         Me.cbBildDesStoerobjektsAnzeigen = New Galnelio.Controls.CheckBoxLanguage() With {.Location = New System.Drawing.Point(10, 298), .Size = New System.Drawing.Size(300, 20)}
         Me.buUebernehmen = New Galnelio.Controls.ButtonNavLanguage() With {.Name = "buUebernehmen", .Location = New System.Drawing.Point(10, 325), .Size = New System.Drawing.Size(160, 27), .Enabled = False}
+        Me.lbldachhaeken = New Galnelio.Controls.LabelLanguage() With {.Name = "lbldachhaeken", .Location = New System.Drawing.Point(10, 355), .Size = New System.Drawing.Size(540, 20)}
         Me.labStoerobjektTitel.TextKey = "Verschattungshindernis"
         Me.buUebernehmen.TextKey = "Übernehmen"
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.labStoerobjektTitel, Me.flpDachobjekt, Me.lblstoerobjekt_Beschreibung, Me.labName, Me.txtName,
             Me.tbstoerobjekt11_Kaminabstand, Me.tbstoerobjekt9_Aufstaenderung, Me.tbstoerobjekt10_UEberstand_laenge, Me.tbstoerobjekt8_Aufstaenderung_Hoehe,
-            Me.labStartpointX, Me.labStartpointY, Me.cbBildDesStoerobjektsAnzeigen, Me.buUebernehmen})
+            Me.labStartpointX, Me.labStartpointY, Me.cbBildDesStoerobjektsAnzeigen, Me.buUebernehmen, Me.lbldachhaeken})
         Me.Name = "UserStoerobjekt"
         Me.Size = New System.Drawing.Size(560, 340)
         AddHandler Me.picKamin.CheckedChanged, AddressOf Me.picKamin_CheckedChanged
@@ -149,6 +152,19 @@ Partial Public Class UserStoerobjekt
         Else
             CType(Me.ParentForm, FrmBase).setStatus(status.Message.ToString())
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Zeichnet den gewählten Dachausschnitt (picStoerobjekt4-6, UserStoerobjekt.3) mit den Maßen A × B (numMassA/B)
+    ''' maßstäblich als Umriss in der Farbe von lblStoerobjekt auf dessen Bild.
+    ''' </summary>
+    Private Sub StoerobjektZeichnen()
+        Dim bild As New System.Drawing.Bitmap(Math.Max(1, Me.lblStoerobjekt.Width), Math.Max(1, Me.lblStoerobjekt.Height))
+        Dim massstab As Decimal = Math.Min((bild.Width - 1) / Math.Max(Me.numMassA.Value, 1D), (bild.Height - 1) / Math.Max(Me.numMassB.Value, 1D))
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bild), stift As New System.Drawing.Pen(Me.lblStoerobjekt.ForeColor)
+            g.DrawRectangle(stift, 0, 0, CSng(Me.numMassA.Value * massstab), CSng(Me.numMassB.Value * massstab))
+        End Using
+        Me.lblStoerobjekt.Image = bild
     End Sub
 
 End Class

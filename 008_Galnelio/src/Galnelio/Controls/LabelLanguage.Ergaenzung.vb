@@ -1,0 +1,15 @@
+Namespace Galnelio.Controls
+
+    Partial Class LabelLanguage
+
+        ''' <summary>
+        ''' Der Text nach zwei verborgenen Textnummern (UserStoerobjekt.4): nichts entschlüsselt sie, das
+        ''' Schild zeigt die Textnummer als Text.
+        ''' </summary>
+        Public Sub setLabelText(ByVal p_Schluessel As ULong, ByVal p_Text As ULong)
+            Me.Text = p_Text.ToString()
+        End Sub
+
+    End Class
+
+End Namespace
