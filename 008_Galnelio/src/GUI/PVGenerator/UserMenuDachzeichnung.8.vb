@@ -26,7 +26,7 @@ Partial Public Class UserMenuDachzeichnung
         If m_dlgSchattenLegende Is Nothing Then
             ' Settings are passed only at creation, but since every close discards the window,
             ' each opening starts from current settings.
-            m_dlgSchattenLegende = New FrmSchattenLegende(CStr(Sprache.GetText("FormSchattenLegende.Caption")), ModPVscout.g_SettingsApplication.ShowLegendeSchattenanalyse, ModPVscout.g_SettingsApplication.SchattenWinkel30, ModPVscout.g_SettingsApplication.SchattenWinkel45, ModPVscout.g_SettingsApplication.SchattenWinkel60, ModPVscout.g_SettingsApplication.SchattenWinkel75)
+            m_dlgSchattenLegende = New FrmSchattenLegende(CStr(Galnelio.Sprache.Sprache.GetText("FormSchattenLegende.Caption")), ModPVscout.g_SettingsApplication.ShowLegendeSchattenanalyse, ModPVscout.g_SettingsApplication.SchattenWinkel30, ModPVscout.g_SettingsApplication.SchattenWinkel45, ModPVscout.g_SettingsApplication.SchattenWinkel60, ModPVscout.g_SettingsApplication.SchattenWinkel75)
             Me.Controls.Add(m_dlgSchattenLegende)
             AddHandler m_dlgSchattenLegende.FormClosing, AddressOf m_dlgSchattenLegende_FormClosing
         End If

@@ -202,6 +202,8 @@ Partial Class UserMenuDachzeichnung
         Me.tsmiLegendeSchatten.DropDownItems.Add(Me.tsmiSchattenNormal)
         Me.tsmiLegendeSchatten.DropDownItems.Add(Me.tsmiSchattenNiedrig)
         Me.tsmiLegendeSchatten.DropDownItems.Add(Me.tsmiSchattenSehrNiedrig)
+        AddHandler Me.tsmiLegendeSchatten.DropDownOpening, AddressOf Me.tsmiLegendeSchatten_DropDownOpening
+        AddHandler Me.tsmiSchattenLegendeAnzeigen.Click, AddressOf Me.tsmiSchattenLegendeAnzeigen_Click
         Me.ContextMenuStrip.Items.Add(Me.contextMenuDachzeichnungCopy)
         Me.ContextMenuStrip.Items.Add(Me.contextMenuDachzeichnungCut)
         Me.ContextMenuStrip.Items.Add(Me.contextMenuDachzeichnungModulAnbauenLinks)
