@@ -19,7 +19,7 @@ Partial Public Class UserModulfeld
             End If
 
             'Bei Metasole ist eine Querbelegung nicht möglich
-            If CType(p_BaseGSys, PVscout.BaseGestellsystem.Velterex).GetVelterexType = Ixdalio.Typ.GestellsystemArt.METASOLE Then
+            If CType(p_BaseGSys, PVscout.BaseGestellsystem.Velterex).GestellsystemArtAufDach = Ixdalio.Typ.GestellsystemArt.METASOLE Then
                 ' This check runs after the roof check and overrides it, so Metasole allows only
                 ' lengthwise mounting even when QuerMontageErlaubt is set.
                 rbSymEquer.Enabled = False
@@ -28,8 +28,8 @@ Partial Public Class UserModulfeld
 
         ElseIf p_IGestellsystem IsNot Nothing Then
 
-            rbSymEquer.Enabled = p_IGestellsystem.DarfQuer(p_Dachkonstruktion)
-            rbSymELaengs.Enabled = p_IGestellsystem.DarfLaengs(p_Dachkonstruktion)
+            rbSymEquer.Enabled = p_IGestellsystem.QuermontageMoeglich(p_Dachkonstruktion)
+            rbSymELaengs.Enabled = p_IGestellsystem.HochkantmontageMoeglich(p_Dachkonstruktion)
 
         Else
             ' With no mounting system of either kind, both directions are disabled and the block
@@ -76,14 +76,14 @@ Partial Public Class UserModulfeld
 
         If rbFeldDimension.Checked Then
             'FeldDimension wurde festgelegt.
-            Me.BelegeNachFeldDimension()
+            Me.AddModulfeldNachDimension()
         ElseIf rbLeistung.Checked Then
             'Leistung festgelegt
             Me.BelegeNachLeistung()
         Else
             ' Any state other than field dimension or power falls through to module count,
             ' including when none of these buttons is checked.
-            Me.BelegeNachModulanzahl()
+            Me.AddModulfeldNachAnzahl()
         End If
 
         ' Redrawing runs last so it picks up the new margins and the refreshed modules.

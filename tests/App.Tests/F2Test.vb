@@ -44,4 +44,47 @@ Public Class F2Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein Modulfeld nach Anzahl über OK der Modulfeld-Maske (UserModulfeld.4 buOK_Click: ohne Wahl der Art nach Anzahl,
+    ''' AddModulfeldNachAnzahl ab der gewählten Ecke links unten) mit dem mitgelieferten 400-W-Modul auf einem Dach von
+    ''' 8 m x 5 m: die 7 Module liegen auf dem Dach; der linke Rand der Maske (20 cm) steht danach in der Zeichnung und ihrer Vorschau.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulfeld_NachAnzahl_UeberOK()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+
+                Using maske As New UserModulfeld(hauptfenster)
+                    maske.cbStartPosition.Items.Add(Galnelio.Dachzeichnung.Typ.StartPosition.LINKSUNTEN)
+                    maske.cbStartPosition.SelectedIndex = 0
+                    maske.tbAnzahlModuleNachAnzahl.Text = "7"
+                    maske.muFeldLinks.Value = 20
+                    maske.buOK_Click(Nothing, EventArgs.Empty)
+                End Using
+
+                Assert.Equal(7, seite.Roof1.RoofElemente1.ListePVModule.Count)
+                Assert.Equal(20, seite.UserDachModule.Vorschau.RandLinks)
+                Assert.Equal(20.0F, seite.Roof1.RoofElemente1.RandLinks_cm)
+            End Using
+        End Using
+    End Sub
+
 End Class

@@ -1,6 +1,16 @@
 Namespace GUI.PVGenerator
 Partial Class UserDachZeichnung
 
+    Private m_UserDachModule As UserDachModule
+
+    ''' <summary>Die Module dieser Ansicht mit der Vorschau des Modulfelds (UserModulfeld.4).</summary>
+    Public ReadOnly Property UserDachModule As UserDachModule
+        Get
+            If m_UserDachModule Is Nothing Then m_UserDachModule = New UserDachModule(Me)
+            Return m_UserDachModule
+        End Get
+    End Property
+
     ''' <summary>
     ''' Das Dach dieser Ansicht (Roof1), unter den Namen, mit denen die Teile der Ansicht es ansprechen.
     ''' </summary>
