@@ -287,6 +287,9 @@ Partial Class Dachobjekt
         Return New Region(pfad)
     End Function
 
+    ''' <summary>Die ID des Daches, auf dem das Objekt liegt (008 GUI/PVGenerator/UserStoerobjekt liest sie); gehaltener Wert.</summary>
+    Public Property DachID As Integer
+
 End Class
 
 End Namespace

@@ -52,6 +52,9 @@ Partial Class Dachobjekt
         End Set
     End Property
 
+        ''' <summary>Ob das Objekt Schatten wirft (008 GUI/PVGenerator/UserStoerobjekt setzt es); gehaltener Wert.</summary>
+        Public Property WirftSchatten As Boolean = True
+
 End Class
 
 End Namespace

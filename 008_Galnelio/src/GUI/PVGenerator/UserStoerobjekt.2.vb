@@ -30,7 +30,7 @@ Namespace GUI.PVGenerator
     ''' <param name="p_H_Cm">Höhe erste Seite</param>
     ''' <param name="p_Ausrichtung">Die Ausrichtung als Winkel</param>
     ''' <remarks></remarks>
-    Private Function ErstelleDisturbObject(ByRef p_EnumStoerobjekt As FehlerhandlingStoerobjekte, _
+    Private Function ErstelleDisturbObject(ByRef p_EnumStoerobjekt As Global.UserStoerobjekt.FehlerhandlingStoerobjekte, _
                                            ByVal p_IDSo As Integer, _
                                            ByVal p_Start_X_Cm As Double, ByVal p_Start_Y_Cm As Double, _
                                            ByVal p_A_Cm As Double, ByVal p_B_Cm As Double, ByVal p_C_Cm As Double, ByVal p_H_Cm As Double, _
@@ -46,7 +46,7 @@ Namespace GUI.PVGenerator
         ' only AbmessungenGiebelgaubeFehlerhaft turns the fields red. Other codes leave the
         ' colours as they are.
         p_EnumStoerobjekt = PruefeGiebelgaube(CSng(p_A_Cm), CSng(p_C_Cm))
-        If p_EnumStoerobjekt = FehlerhandlingStoerobjekte.KeinFehler Then
+        If p_EnumStoerobjekt = Global.UserStoerobjekt.FehlerhandlingStoerobjekte.KeinFehler Then
           Dim bildGiebelgaube As Image = Nothing
           If chkMitBild.Checked Then
             bildGiebelgaube = picGiebelgaube.Image
@@ -57,7 +57,7 @@ Namespace GUI.PVGenerator
                                 m_HauptdachNeigung_grad, p_A_Cm / 100, p_C_Cm / 100, p_H_Cm / 100)
           nudA.BackColor = Color.White
           nudC.BackColor = Color.White
-        ElseIf p_EnumStoerobjekt = FehlerhandlingStoerobjekte.AbmessungenGiebelgaubeFehlerhaft Then
+        ElseIf p_EnumStoerobjekt = Global.UserStoerobjekt.FehlerhandlingStoerobjekte.AbmessungenGiebelgaubeFehlerhaft Then
           nudA.BackColor = Color.Red
           nudC.BackColor = Color.Red
         End If
@@ -158,15 +158,15 @@ Namespace GUI.PVGenerator
       For i = 0 To CInt(Frm_X_Anzahl.Value)
         bildX_Cm = p_Start_X_Cm + (p_A + CSng(Frm_X_Abstand.Value)) * i
         If i <> 0 Then
-          Dim FehlerCode As FehlerhandlingStoerobjekte = FehlerhandlingStoerobjekte.KeinFehler
+          Dim FehlerCode As Global.UserStoerobjekt.FehlerhandlingStoerobjekte = Global.UserStoerobjekt.FehlerhandlingStoerobjekte.KeinFehler
           ' A new ID is read for every copy before that copy is added. The CType calls throw if
           ' the parent form is not a FrmMain.
-          Dim IDSO As Integer = CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AktivesDach.Stoerobjekte.NeueID
-          Dim ausrichtung As Integer = CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AktivesDach.Ausrichtung
+          Dim IDSO As Integer = CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.Zeichnung.RoofElemente.getNextIDPVDisturbObject()
+          Dim ausrichtung As Integer = CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.Zeichnung.DatenZeichnung.Ausrichtung_grad
           Dim pvd As Dachobjekt = ErstelleDisturbObject(FehlerCode, IDSO, CDbl(bildX_Cm), p_Start_Y_Cm, p_A, p_B, p_C, p_H, ausrichtung)
-          CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AddPVDisturbObject(pvd)
+          CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.AddPVDisturbObject(pvd)
         End If
-        If chkRichtungY.Checked Then
+        If cbRichtungY.Checked Then
           ErweitertRichtungY(p_PvoData, p_FactorX, p_FactorY, CSng(bildX_Cm), p_Start_Y_Cm, p_A, p_B, p_C, p_H)
         End If
       Next
@@ -198,12 +198,12 @@ Namespace GUI.PVGenerator
         ' Berechnung der Y-Koordiante 
         locationY_Cm = CSng(p_Start_Y_Cm + (p_SizeHYCmSumme + CSng(Frm_Y_Abstand.Value)) * iY)
 
-        Dim Fehlermeldung As FehlerhandlingStoerobjekte = FehlerhandlingStoerobjekte.KeinFehler
-        Dim IDSO As Integer = CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AktivesDach.Stoerobjekte.NeueID
-        Dim ausrichtung As Integer = CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AktivesDach.Ausrichtung
+        Dim Fehlermeldung As Global.UserStoerobjekt.FehlerhandlingStoerobjekte = Global.UserStoerobjekt.FehlerhandlingStoerobjekte.KeinFehler
+        Dim IDSO As Integer = CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.Zeichnung.RoofElemente.getNextIDPVDisturbObject()
+        Dim ausrichtung As Integer = CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.Zeichnung.DatenZeichnung.Ausrichtung_grad
 
         Dim pvd As Dachobjekt = ErstelleDisturbObject(Fehlermeldung, IDSO, p_Start_X_Cm, locationY_Cm, p_A, p_B, p_C, p_H, ausrichtung)
-        CType(m_parentForm, FrmMain).UserPVGenerator1.UserDachZeichnung1.AddPVDisturbObject(pvd)
+        CType(m_parentForm, FrmMain).navUserMainFrameUserContainer.userDachZeichnung1.AddPVDisturbObject(pvd)
       Next
     End Sub
 
@@ -213,7 +213,7 @@ Namespace GUI.PVGenerator
         nudB.Enabled = False
         nudC.Enabled = True
         nudNeigung.Enabled = True
-        lblHinweis.Text = Uebersetze("")
+        lblHinweis.Text = Uebersetzen("")
 
         nudA.Text = ""
         nudC.Text = ""

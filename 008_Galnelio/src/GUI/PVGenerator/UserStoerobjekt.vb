@@ -38,7 +38,7 @@ Partial Public Class UserStoerobjekt
         Dim aktuelleEbene As Integer
         Dim parameterA As Single
         Dim parameterB As Single
-        Dim fehler As FehlerhandlingStoerobjekte
+        Dim fehler As Global.UserStoerobjekt.FehlerhandlingStoerobjekte
         Dim posX As Single
         Dim posY As Single
         Dim parameterC As Single
@@ -83,22 +83,22 @@ Partial Public Class UserStoerobjekt
         End Try
 
         'Position setzen
-        posX = CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.AktuellesDach.Breite / CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.Skalierung
-        posY = CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.AktuellesDach.Breite / CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.Skalierung
+        posX = CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.DatenZeichnung.Breite / CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.ScaleFactor
+        posY = CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.DatenZeichnung.Breite / CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.ScaleFactor
 
         neuesObjekt = Nothing
         dachID = 0
         ' A new object goes on the current roof. Otherwise, or when no roof is active, it keeps
         ' the roof of the edited object m_Obj.
-        If CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.AktuellesDach IsNot Nothing AndAlso m_IstNeu Then
-            dachID = CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.AktuellesDach.ID
+        If CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.DatenZeichnung IsNot Nothing AndAlso m_IstNeu Then
+            dachID = CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.DatenZeichnung.ID
         Else
             dachID = m_Obj.DachID
         End If
 
         'Objekt anlegen
-        fehler = FehlerhandlingStoerobjekte.KeinFehler
-        aktuelleEbene = CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).Zeichnung.AktuelleEbene
+        fehler = Global.UserStoerobjekt.FehlerhandlingStoerobjekte.KeinFehler
+        aktuelleEbene = CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).Zeichnung.RoofElemente.DachModus
         neuesObjekt = ErstelleDisturbObject(fehler, dachID, breite, laenge, hoehe, parameterA, parameterB, parameterC, aktuelleEbene)
         CType(m_parentForm, FrmMain).Refresh()
 
@@ -106,14 +106,14 @@ Partial Public Class UserStoerobjekt
         ' no message, and the panel still closes below.
         If neuesObjekt Is Nothing Then
             Select Case fehler
-                Case FehlerhandlingStoerobjekte.AbmessungenGiebelgaubeFehlerhaft
+                Case Global.UserStoerobjekt.FehlerhandlingStoerobjekte.AbmessungenGiebelgaubeFehlerhaft
                     CType(m_parentForm, FrmMain).Activate()
-                    ModMsgBox.MsgBox(CommonTasks.Translate("Objekt konnte nicht angelegt werden."), MsgBoxStyle.OkOnly, CommonTasks.Translate("Icarus 5350"), 0, 0, 0)
+                    ModMsgBox.MsgBox(Uebersetzen("Objekt konnte nicht angelegt werden."), MsgBoxStyle.OkOnly, Uebersetzen("Icarus 5350"), 0, 0, 0)
                     TryCast(Me.ParentForm, FrmBase).SetzeErgebnis(False)
             End Select
         Else
             If Not String.IsNullOrEmpty(bezeichnung) Then
-                neuesObjekt.Bezeichnung = bezeichnung
+                neuesObjekt.Name = bezeichnung
             End If
 
             ' Cuboid types never cast shadows. Other types follow the shadow checkbox.
@@ -126,16 +126,16 @@ Partial Public Class UserStoerobjekt
             status = Nothing
             ' A new object is added to the drawing. An existing one is updated against m_Obj.
             If m_IstNeu Then
-                status = CType(CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).AddPVDisturbObject(neuesObjekt), Galnelio.Controls.StatusMonitor.Objekt)
+                status = CType(CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).AddPVDisturbObject(neuesObjekt), Galnelio.Controls.StatusMonitor.Objekt)
             ElseIf m_Obj IsNot Nothing Then
-                status = CType(CType(m_parentForm, FrmMain).AktuellesModul.Ansicht, UserDachZeichnung).UpdatePVDisturbObject(neuesObjekt, m_Obj)
+                status = CType(CType(m_parentForm, FrmMain).AktivesModul, UserDachZeichnung).UpdatePVDisturbObject(neuesObjekt, m_Obj)
             End If
 
             'Objekte in Richtung X bzw. Y ergänzen
             If cbRichtungX.Checked Then
-                ErstelleObjekteRichtungX(neuesObjekt, posX, posY, breite, laenge, hoehe, parameterA, parameterB, parameterC)
+                ErweitertRichtungX(neuesObjekt, posX, posY, breite, laenge, hoehe, parameterA, parameterB, parameterC)
             ElseIf cbRichtungY.Checked Then
-                ErstelleObjekteRichtungY(neuesObjekt, posX, posY, breite, laenge, hoehe, parameterA, parameterB, parameterC)
+                ErweitertRichtungY(neuesObjekt, posX, posY, breite, laenge, hoehe, parameterA, parameterB, parameterC)
             End If
 
             ' The status comes from the add or update, not from the extra objects created along X
@@ -143,7 +143,7 @@ Partial Public Class UserStoerobjekt
             If status.Farbe = Galnelio.Controls.StatusMonitor.Farbe.NOTOK Then
                 CType(m_parentForm, FrmMain).Activate()
                 TryCast(Me.ParentForm, FrmBase).SetzeErgebnis(False)
-                ModMsgBox.MsgBox(status.Meldung.ToString(), MsgBoxStyle.Information, "", 0, 0, 0)
+                ModMsgBox.MsgBox(status.Message.ToString(), MsgBoxStyle.Information, "", 0, 0, 0)
             Else
                 TryCast(Me.ParentForm, FrmBase).SetzeErgebnis(True)
                 CType(m_parentForm, FrmMain).Activate()
