@@ -79,7 +79,7 @@ Partial Public Class UserPreiskalkulation_PVscout
         Next
 
         ' Schrauben
-        For Each schraube As Calnovia.Artikel.Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()
+        For Each schraube As Calnovia.Artikel.Schraube In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()
             If schraube.Artikelnummer = artikel.Artikel.Artikelnummer Then
                 Return schraube
             End If
