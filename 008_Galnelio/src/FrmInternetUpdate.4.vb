@@ -86,7 +86,7 @@ Partial Public Class FrmInternetUpdate
         m_filenameProgramm = IO.Path.Combine(m_LocalDirTempInternetUpdateFiles, fileName)
 
         ' Versionsdatei herunterladen
-        m_fcodeProgramm = Galnelio.Web.ModWeb.downloadFileViaHTTP(Me.DownloadDirVersionsdatei, m_filenameProgramm, AddressOf shouldStoppProgrammUpdate, Nothing, True, m_LoginUser, m_LoginPass, m_WebProxy, 0)
+        m_fcodeProgramm = Galnelio.Web.ModWeb.downloadFileViaHTTP(Me.getProgrammupdateCheckdatei(), m_filenameProgramm, AddressOf shouldStoppProgrammUpdate, Nothing, True, m_LoginUser, m_LoginPass, m_WebProxy, 0)
 
         If m_fcodeProgramm <> 0 Then
             Me.setStatus(getSprachText(""), m_fcodeProgramm, True)
@@ -103,8 +103,8 @@ Partial Public Class FrmInternetUpdate
         m_EsWurdeEineNeueSetupEXEherruntergeladen = False
         m_EsLiegtKeineNeueSetupDateiVor = False
 
-        If Not Me.cbProgrammUpdateErzwingen.Checked Then
-            If remoteVersion.CompareTo(New Version(VersioName)) <= 0 Then
+        If Not Me.cbDownloadErzwingen.Checked Then
+            If remoteVersion.CompareTo(New Version(Me.AktuelleProgrammVersion)) <= 0 Then
                 Me.setStatus(getSprachText(""), 0, False)
                 m_EsLiegtKeineNeueSetupDateiVor = True
                 Exit Sub
@@ -120,7 +120,7 @@ Partial Public Class FrmInternetUpdate
             Exit Sub
         End If
 
-        Me.m_fcodeProgramm = Galnelio.Web.ModWeb.downloadFileViaHTTP(Me.DownloadDirSetupEXE, m_LocalDirSetupEXE, AddressOf shouldStoppProgrammUpdate, AddressOf perormProgressbarStep, True, m_LoginUser, m_LoginPass, m_WebProxy, 0)
+        Me.m_fcodeProgramm = Galnelio.Web.ModWeb.downloadFileViaHTTP(Me.getProgrammupdateSetupdatei(), m_LocalDirSetupEXE, AddressOf shouldStoppProgrammUpdate, AddressOf performProgrammUpdate, True, m_LoginUser, m_LoginPass, m_WebProxy, 0)
 
         If m_fcodeProgramm = 0 Then
             m_EsWurdeEineNeueSetupEXEherruntergeladen = True
@@ -152,7 +152,7 @@ Partial Public Class FrmInternetUpdate
     Private Sub BackgroundWorkerStandorteUpdate_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
 
         Me.setStatus(getSprachText(""), 0, False)
-        Me.InternetAktualisierungStandortDatensätze()
+        Me.DownloadProcessStandorte()
 
     End Sub
     Private Sub BackgroundWorkerStandorteUpdate_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
@@ -187,7 +187,7 @@ Partial Public Class FrmInternetUpdate
     Private Sub cbStandortUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim ctrl As Control
 
-        For Each ctrl In Me.gbStandortUpdate.Controls
+        For Each ctrl In Me.grpStandorte.Controls
             If ctrl.Name <> Me.cbStandortUpdate.Name Then
                 If ctrl.Name <> Me.ProgressBarStandort.Name Then
                     If Me.cbStandortUpdate.Checked Then
@@ -199,7 +199,7 @@ Partial Public Class FrmInternetUpdate
             End If
         Next
 
-        Me.setzeButtonStatus()
+        Me.checkButtonStart()
     End Sub
 
 

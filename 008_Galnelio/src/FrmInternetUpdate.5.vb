@@ -28,11 +28,11 @@ Partial Public Class FrmInternetUpdate
         Dim firstFileDownloaded As String = ""
         Try
             m_filenameStandort = System.IO.Path.Combine(m_LocalDirTempInternetUpdateFiles, LocalAndServerFiles.TRANSCOATINDEX)
-            m_fcodeStandort = downloadFileViaHTTP(EXTERNAL_UPDATE_STANDORTE, m_filenameStandort, AddressOf shouldStoppStandorteUpdate, Nothing, True, m_LoginUser, m_LoginPass, m_WebProxy)
+            m_fcodeStandort = downloadFileViaHTTP(m_StandortAdresse, m_filenameStandort, AddressOf shouldStoppStandorteUpdate, Nothing, True, m_LoginUser, m_LoginPass, m_WebProxy)
             ' Stops before the cleanup below, so local files are deleted only when a fresh index
             ' was actually downloaded.
             If m_fcodeStandort <> 0 Then
-                addMessage(Translations.GetTranslation(LId.CouldNotDownloadCanada), m_fcodeStandort, True)
+                setStatus(GetTranslate(Ressources.CouldNotDownloadCanada), m_fcodeStandort, True)
                 System.Threading.Thread.Sleep(550)
                 Exit Sub
             End If
@@ -101,10 +101,10 @@ Partial Public Class FrmInternetUpdate
             Next
             For Each filename As String In downloadList
                 ' Abort is checked before each file; files finished earlier stay in place.
-                If Not Me.ShouldAbort Then
+                If Not Me.shouldStoppStandorteUpdate() Then
                     firstFileDownloaded = System.IO.Path.Combine(m_LocalDirStandorte, filename)
                     m_filenameStandort = System.IO.Path.Combine(m_LocalDirStandorte, filename)
-                    m_fcodeStandort = downloadFileViaHTTP(EXTERNAL_UPDATE_STANDORTE & filename, m_filenameStandort, AddressOf shouldStoppStandorteUpdate, AddressOf ProgressbarPerformStandortupdate, False, m_LoginUser, m_LoginPass, m_WebProxy)
+                    m_fcodeStandort = downloadFileViaHTTP(m_StandortAdresse & filename, m_filenameStandort, AddressOf shouldStoppStandorteUpdate, AddressOf performStandorteUpdate, False, m_LoginUser, m_LoginPass, m_WebProxy)
                     ' A failed file is skipped without a message. The flag is set only when at
                     ' least one file arrives.
                     If m_fcodeStandort = 0 Then
@@ -125,8 +125,8 @@ Partial Public Class FrmInternetUpdate
             End If
             ' 1000 marks an exception, as distinct from a code returned by the download itself.
             m_fcodeStandort = 1000
-            addMessage(Translations.GetTranslation(LId.CouldNotDownloadCanada), m_fcodeStandort, True)
-            protocolError(String.Concat(Translations.GetTranslation(LId.CouldNotDownloadCanada), " for ", ex.Message, ":", ex.StackTrace))
+            setStatus(GetTranslate(Ressources.CouldNotDownloadCanada), m_fcodeStandort, True)
+            protocolError(String.Concat(GetTranslate(Ressources.CouldNotDownloadCanada), " for ", ex.Message, ":", ex.StackTrace))
         Finally
             m_filenameStandort = ""
         End Try
@@ -159,15 +159,15 @@ Partial Public Class FrmInternetUpdate
         ElseIf value > 100 Then
             value = 100
         End If
-        Me.ProgressDatenbank.Value = value
+        Me.pbDatenbank.Value = value
     End Sub
 
     Private Function shouldStoppDatenbankUpdate() As Boolean
-        Return Me.ProgressDatenbank.Abort
+        Return Me.bwDatenbank.CancellationPending
     End Function
 
     Private Sub BackgroundWorkerDatenbankUpdate_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
-        addMessage(Translations.GetTranslation(LId.ConnectingToHost))
+        setStatus(GetTranslate(Ressources.ConnectingToHost), 0, False)
         exportUpdatedArtikel() ' die Datenbanken müssen schließlich immer aktuell sein, da hier die Preise gepflegt werden können !!!
     End Sub
 
@@ -182,9 +182,9 @@ Partial Public Class FrmInternetUpdate
         Me.lblDatenbankProzent.Text = Me.pbDatenbank.Value.ToString("") & ""
         ' The open project's article database is reloaded only when new database data arrived.
         If m_EsWurdenNeueDatenbankHerrunterGeladen AndAlso IstProjektGeoeffnet() Then
-            ReloadArtikelDatenbank()
+            ModPVscout.CallReloadDatenbanken()
         End If
-        addMessage(Translations.GetTranslation(LId.NOCHANGES))
+        setStatus(GetTranslate(Ressources.NOCHANGES), 0, False)
     End Sub
 
     Private Sub exportUpdatedArtikel()
@@ -193,15 +193,15 @@ Partial Public Class FrmInternetUpdate
         If Not String.IsNullOrEmpty(serialisationpfad) Then
             ' Quavitec serializes the whole updated data set; full and portable versions export
             ' only the changed articles. Other licenses write nothing.
-            If AktuelleLizenz.IstQuavitec Then
+            If Galnelio.Lizenz.Lizenzverwaltung.AktuelleLizenz.IstQuavitec Then
                 Dim dbCopy As New Galnelio.ERP.Data(DirectCast(GetUpdatedArtikelDBs_Quavitec(), System.Collections.Generic.IEnumerable(Of Galnelio.Artikel.Artikel)))
                 ' With no databases the existing file is left untouched.
-                If dbCopy.WR_DB_Types.Count = 0 Then Exit Sub
+                If dbCopy.getAnzahlOtherItems() = 0 Then Exit Sub
                 ModPVscout.g_SerializerDatenbanken.startSerialize(Of Galnelio.ERP.Data)(
                         serialisationpfad,
                         dbCopy,
                         Galnelio.Helper.XML.enumSerialisationType.DESERIALIZE)
-            ElseIf AktuelleLizenz.IstVollversion OrElse AktuelleLizenz.IstPortable Then
+            ElseIf Galnelio.Lizenz.Lizenzverwaltung.AktuelleLizenz.IstVollversion OrElse Galnelio.Lizenz.Lizenzverwaltung.AktuelleLizenz.IstPortable Then
                 ' und (wichtig!) nur die Artikel exportieren, die sich geändert haben
                 Dim artikels As List(Of Galnelio.Artikel.Artikel) = GetUpdatedArtikelDBs()
                 ' Nothing changed, so the existing export is kept.
@@ -211,11 +211,11 @@ Partial Public Class FrmInternetUpdate
                 Dim lst2serialize As New System.Collections.Generic.List(Of Galnelio.ERP.ArtikelItem)
 
                 For Each a As Galnelio.Artikel.Artikel In artikels
-                    lst2serialize.Add(a.ToERP(False).GetArtikelItem)
+                    lst2serialize.Add(Galnelio.ERP.Stammdaten.returnStammartikel(a))
                 Next
                 artlist.updateArtikels(lst2serialize)
 
-                serializeArtikelListe(serialisationpfad, artlist)
+                Galnelio.ERP.Stammdaten.writeStammdaten(serialisationpfad, artlist)
             End If
         End If
     End Sub

@@ -13,6 +13,9 @@ Partial Public Class FrmInternetUpdate
         Public Const Allg_UpdateunbekannterFehler As String = "Allg_UpdateunbekannterFehler"
         Public Const AnzahlVorhanden As String = "AnzahlVorhanden"
         Public Const AllgLeerString As String = ""
+        Public Const CouldNotDownloadCanada As String = "CouldNotDownloadCanada"
+        Public Const ConnectingToHost As String = "ConnectingToHost"
+        Public Const NOCHANGES As String = "NOCHANGES"
     End Class
 
     ' Die Namen der Parameter der Anfrage an den Aktualisierungsserver (je sein eigener Name) und

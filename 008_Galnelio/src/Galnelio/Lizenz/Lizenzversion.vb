@@ -24,6 +24,22 @@ Namespace Galnelio.Lizenz
             End Get
         End Property
 
+        ''' <summary>
+        ''' Keine Lizenzstufe des Programms steht für die Quavitec- oder die portable Version, daher
+        ''' schaltet keine Lizenz sie frei.
+        ''' </summary>
+        Public ReadOnly Property IstQuavitec As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public ReadOnly Property IstPortable As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
     End Class
 
 End Namespace
