@@ -32,7 +32,7 @@ Partial Public Class FrmInternetUpdate
             ' Datenbanken herunterladen
             '
             m_filenameDatenbank = IO.Path.Combine(Me.m_LocalDirTempInternetUpdateFiles, "datenbanken.lst")
-            m_fcodeDatenbank = ModWeb.downloadFileViaHTTP(GetURLDatenbankenfiles(), _
+            m_fcodeDatenbank = ModWeb.downloadFileViaHTTP(getDatenbankupdateCheckdatei(), _
                                                           m_filenameDatenbank, _
                                                           AddressOf shouldStoppDatenbankUpdate, _
                                                           Nothing, _
@@ -42,7 +42,7 @@ Partial Public Class FrmInternetUpdate
 
             If Me.m_fcodeDatenbank <> 0 Then
                 ' Oh je, da ist etwas schief gegangen
-                Me.WriteErrorLog(Lang("MsgFehlerDatenbankDownload"), Me.m_fcodeDatenbank, True)
+                Me.WriteErrorLog(GetTranslate("MsgFehlerDatenbankDownload"), Me.m_fcodeDatenbank, True)
                 Threading.Thread.Sleep(550)
             Else
                 Dim lst As Hashtable = New Hashtable()
@@ -108,7 +108,7 @@ Partial Public Class FrmInternetUpdate
                                     End If
                                 End If
                             Catch ex As Exception
-                                ModErrLogging.WriteLogEntry("Delete File not sewccsesfull " & filename & ".")
+                                Galnelio.Log.Log.Add("Delete File not sewccsesfull " & filename & ".")
                             End Try
                         End If
                     Next
@@ -184,7 +184,7 @@ Partial Public Class FrmInternetUpdate
                         m_filenameDatenbank = IO.Path.Combine(m_LocalDirDatenbank, dbFile)
                         fiErr = New IO.FileInfo(Me.m_filenameDatenbank)
                         ModFileAndPath.CreateDirectory(fiErr.DirectoryName, True)
-                        Me.m_fcodeDatenbank = ModWeb.downloadFileViaHTTP(Me.GetURLDatenbankenfile(dbFile), _
+                        Me.m_fcodeDatenbank = ModWeb.downloadFileViaHTTP(Me.getDatenbankupdateDatenbankdatei(dbFile), _
                                                                          Me.m_filenameDatenbank, _
                                                                          AddressOf shouldStoppDatenbankUpdate, _
                                                                          AddressOf Me.ModifyProgressBar, _
@@ -201,7 +201,7 @@ Partial Public Class FrmInternetUpdate
                     Next
 
                     If lstUpdates.Contains("Start_") Then
-                        Me.WriteErrorLog(Lang("MsgStartdatenbankAktualisiert"), 0, False)
+                        Me.WriteErrorLog(GetTranslate("MsgStartdatenbankAktualisiert"), 0, False)
                         IO.File.Delete(Windows.Forms.Application.LocalUserAppDataPath & "\last_edit.txt")
                         Windows.Forms.Application.DoEvents()
                         IO.File.WriteAllText(Windows.Forms.Application.LocalUserAppDataPath & "\last_edit.txt", CStr(lst("Start_")))
@@ -217,7 +217,7 @@ Partial Public Class FrmInternetUpdate
                 ModFileAndPath.DeleteFileFc(sErrorFile)
             End If
             m_fcodeDatenbank = 1000
-            Me.WriteErrorLog(Lang("MsgFehlerDatenbankDownload"), Me.m_fcodeDatenbank, True)
+            Me.WriteErrorLog(GetTranslate("MsgFehlerDatenbankDownload"), Me.m_fcodeDatenbank, True)
         Finally
             Me.m_filenameDatenbank = ""
         End Try
@@ -248,7 +248,7 @@ Partial Public Class FrmInternetUpdate
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub cbDatenbankUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        For Each Ctl As System.Windows.Forms.Control In Me.GroupBox1.Controls
+        For Each Ctl As System.Windows.Forms.Control In Me.grpDatenbank.Controls
             If Ctl.Name = Me.cbDatenbankUpdate.Name Then
                 ' do nothing
             ElseIf Ctl.Name = Me.rcbUpdateMethode.Name Then
@@ -261,7 +261,7 @@ Partial Public Class FrmInternetUpdate
         Next
 
         ' alle Update abhängigen Elemente anpassen
-        Me._AdaptUpdateMethodeFields()
+        Me.checkButtonStart()
     End Sub
     Private Sub labEulaLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim sEulaText As String
