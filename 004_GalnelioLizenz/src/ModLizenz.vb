@@ -48,8 +48,6 @@ Public Module ModLizenz
         SeriennummerDeaktiviert
         SeriennummerPasstNichtZumProgrammnamen = 9
         ProgrammVersionZuHoch = 10
-        ''' <summary>Der Schlüssel ist gültig, und der Server hat die Lizenzdaten dabei erneuert (008 FrmInternetUpdate.4 lädt dann die Modultabelle wie bei OK).</summary>
-        Updated = 11
     End Enum
 
     ''' <summary>

@@ -40,7 +40,7 @@ Partial Public Class FrmInternetUpdate
 
         stateCheck = s_license.checkLicence(True, Me.m_WebProxy)
 
-        If (stateCheck = ModLizenz.stateCheckLicense.OK) Or (stateCheck = ModLizenz.stateCheckLicense.Updated) Then
+        If (stateCheck = ModLizenz.stateCheckLicense.OK) Or (stateCheck = ModLizenz.stateCheckLicense.KeyOKwarDeaktivWurdeWiederAktiviert) Then
             s_license.downloadModulTable(Me.m_WebProxy.Credentials)
             s_license.getPathModulTable(m_licenseFileName)
         End If
