@@ -40,4 +40,9 @@ Partial Public Class RoofElemente
         Me.Bereich = RectangleF.Empty
     End Sub
 
+    ''' <summary>Nach dem Verlängern der Schienen, wenn alle Modulfelder ihr Gestell neu gelegt haben (aus dem Aufrufer in 008 geschrieben; der Name sagt nichts Klares): die Elemente werden neu gezeichnet.</summary>
+    Public Sub prepareTBonMc()
+        Me.Invalidate()
+    End Sub
+
 End Class

@@ -7,5 +7,8 @@ Namespace Controls
         Public Property istHorizontal As Boolean
         ' A point counts as a fastening until a field marks it invalid.
         Public Property BefestigungspunktGueltig As Boolean = True
+        ' Ob der Punkt ein Modul befestigt (008 UserDachZeichnung zählt diese Punkte als Punkte der
+        ' Modulbefestigung in die Bedarfsliste): nein, bis ein Feld ihn so markiert.
+        Public Property isModulPort As Boolean
     End Class
 End Namespace

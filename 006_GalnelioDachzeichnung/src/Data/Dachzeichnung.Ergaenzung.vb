@@ -236,6 +236,14 @@ Partial Class Dachzeichnung
         End Get
     End Property
 
+    ''' <summary>
+    ''' Die eben beim Legen des Gestells erstellte Bedarfsliste (008 UserDachZeichnung, Schienen verlängern) wird die
+    ''' Bedarfsliste der Zeichnung, wie es uebernehmeBedarfsliste nach dem Legen aller Modulfelder tut.
+    ''' </summary>
+    Public Sub LetzteBedarfsListeErstellen(ByVal p_Liste As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
+        Me.BedarfsListe = p_Liste
+    End Sub
+
 End Class
 
 End Namespace

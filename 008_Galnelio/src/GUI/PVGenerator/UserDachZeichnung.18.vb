@@ -164,7 +164,7 @@ Partial Public Class UserDachZeichnung
 
         regSchiene = New Region(gPathSchiene)
 
-        If Me.Roof1.RoofElemente1.RegionenUeberschneidenSich(regSchiene, p_outofroof) Then
+        If Me.Roof1.RoofElemente1.IsRegionIntersectingRegion(regSchiene, p_outofroof) Then
             Return True
         Else
             Return False
@@ -212,7 +212,7 @@ Partial Public Class UserDachZeichnung
                 modf.setzeGestellsystemInRoofelemente(Me.Roof1.RoofElemente1, bl)
             Next
 
-            Me.Roof1.RoofElemente1.aktualisiereCanvas(1.0F)
+            Me.Roof1.RoofElemente1.setRoofScale(1.0F)
             Me.Roof1.RoofElemente1.prepareTBonMc()
 
             ' The rail lists are read only after all fields have written their rails into
