@@ -34,4 +34,9 @@ Partial Public Class DaecherListe
         Return Dateiname
     End Function
 
+    ''' <summary>Das gewählte Dach des Projekts (ModPVscout.getAktuellesDach); aus dem Aufrufer (ModPVscout.5) geschrieben.</summary>
+    Public Function getSelectedDach() As Dachzeichnung.Data.Dachzeichnung
+        Return ModPVscout.getAktuellesDach()
+    End Function
+
 End Class

@@ -15,6 +15,12 @@ Partial Public Class Projekt
     ''' </summary>
     Public Property BillofMaterialsSpeicher As Galnelio.Stueckliste.BillOfMaterialsListe
 
+    ''' <summary>Die Zelltechnologie des Moduls des gewählten Dachs, die ModPVscout.5 den Gestellen von Zenlalio und elmenia gibt (ohne Modul: die erste).</summary>
+    Public Function getTechnologie() As Galnelio.Typ.Zellen
+        If Me.Modul Is Nothing Then Return Nothing
+        Return Me.Modul.Technologie
+    End Function
+
     ' Werte, die die Screens, die Auslegung und die Ausdrucke am Projekt setzen und lesen und die
     ' das Projekt für sie hält.
 

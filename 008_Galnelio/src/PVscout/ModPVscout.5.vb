@@ -30,7 +30,7 @@ Public Module ModPVscout
         ' Both loads are computed once, from the project and the currently selected roof, and the
         ' same pair goes to every roof below. Item1 is the ground snow load and Item2 the wind
         ' load, both in kN/m².
-        Dim default_values As Tuple(Of Decimal, Decimal) = Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(g_projekt, CType(g_projekt.DcZeichnung.getSelectedDach(), PVscout.Dachzeichnung.DatenDachzeichnung))
+        Dim default_values As Tuple(Of Decimal, Decimal) = Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(g_projekt, CType(g_projekt.Dachzeichnungen.getSelectedDach(), PVscout.Dachzeichnung.DatenDachzeichnung))
 
         For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In g_projekt.listeDaecher
 
