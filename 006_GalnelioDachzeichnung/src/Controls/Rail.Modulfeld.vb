@@ -34,6 +34,13 @@ Namespace Controls
             End Get
         End Property
 
+        ' The rail's top edge in mm (Top_cm * 10), as 008 UserDachZeichnung.16 lays the simulated load of a longer rail in mm.
+        Public ReadOnly Property Y0 As Single
+            Get
+                Return Me.Top_cm * 10.0F
+            End Get
+        End Property
+
         Public ReadOnly Property Laenge As Double
             Get
                 Return Me.Laenge_m

@@ -21,4 +21,5 @@ Public Enum VerlaengerungsMoeglichkeiten
     IN_ALLE_RICHTUNGEN
     NACH_RECHTS_UND_UNTEN
     NACH_LINKS_UND_OBEN
+    Unten
 End Enum

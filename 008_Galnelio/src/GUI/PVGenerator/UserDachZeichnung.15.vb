@@ -56,14 +56,14 @@ Partial Public Class UserDachZeichnung
         '--------------------------------------------------------------------------------- SingleFixMontageKit:
 
         If TypeOf Me.Roof1.RoofData.Gestellsystem Is SingleFix AndAlso _
-           DirectCast(Me.Roof1.RoofData.Gestellsystem, SingleFix).MeinArt = SingleFix.Art.SingleFixMontageKit Then
+           DirectCast(Me.Roof1.RoofData.Gestellsystem, SingleFix).SingleFixArt = SingleFix.Art.SingleFixMontageKit Then
 
             sparrenZaehlen = False
 
             '--------------------------------------------------------------------------------- IXRATEC.ReDuceTrapezblech:
 
-        ElseIf TypeOf Me.Roof1.RoofData.Gestellsystem Is IXRATEC.ReDuceEinlagigTrapez AndAlso _
-               TryCast(Me.Roof1.RoofData.Gestellsystem, IXRATEC.ReDuceEinlagigTrapez).Bezeichnung.Contains(Trim("")) Then
+        ElseIf TypeOf Me.Roof1.RoofData.Gestellsystem Is PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez AndAlso _
+               TryCast(Me.Roof1.RoofData.Gestellsystem, PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez).Bezeichnung.Contains(Trim("")) Then
 
             sparrenZaehlen = False
 
@@ -77,7 +77,7 @@ Partial Public Class UserDachZeichnung
             ' and counts again.
             anzahlSparren = 0
             For Each sparrenpunkt In DirectCast(Me.Roof1.RoofElemente, RoofElemente).RafterPoints
-                If sparrenpunkt.IstBelegt Then
+                If sparrenpunkt.IsActive Then
                     anzahlSparren += 1
                 End If
             Next
@@ -202,21 +202,21 @@ Partial Public Class UserDachZeichnung
         ' fields through the two-dimensional interface.
         If TypeOf Me.Roof1.RoofData.Gestellsystem Is EinlagigMelvaTo Then
 
-            Call InitialisiereGestellsystem(art_d_dach, _
-                                             DirectCast(r_aktuelleDaten.Gestellsystem, IEindimensionalesGestellsystem).Modulfelder, _
+            Call KlemmenEinlagigFehlerhafteModuleAufVerlaengernPruefen(art_d_dach, _
+                                             DirectCast(r_aktuelleDaten.Gestellsystem, IEindimensionalesGestellsystem).SchienenbreiteEindimensional_m, _
                                              an_EW_oder_Sparren, aktuelleRegion)
 
         ElseIf TypeOf Me.Roof1.RoofData.Gestellsystem Is KlemmsystemEinlagig OrElse _
                TypeOf Me.Roof1.RoofData.Gestellsystem Is FixZ Then
 
-            Call InitialisiereGestellsystem(art_d_dach, _
-                                             DirectCast(r_aktuelleDaten.Gestellsystem, IEindimensionalesGestellsystem).Modulfelder, _
+            Call KlemmenEinlagigFehlerhafteModuleAufVerlaengernPruefen(art_d_dach, _
+                                             DirectCast(r_aktuelleDaten.Gestellsystem, IEindimensionalesGestellsystem).SchienenbreiteEindimensional_m, _
                                              an_EW_oder_Sparren, aktuelleRegion)
 
         ElseIf TypeOf Me.Roof1.RoofData.Gestellsystem Is ZweilaigigesKlemmsystem Then
 
-            Call InitialisiereGestellsystem(art_d_dach, _
-                                             DirectCast(r_aktuelleDaten.Gestellsystem, IZweidimensionalesGestell).Modulfelder, _
+            Call KlemmenZweiLagigFehlerhafteModuleAufVerlaengernPruefen(art_d_dach, _
+                                             DirectCast(r_aktuelleDaten.Gestellsystem, IZweidimensionalesGestell).SchienenbreiteZweindimensional_m, _
                                              an_EW_oder_Sparren, aktuelleRegion)
 
         End If

@@ -68,7 +68,7 @@ Namespace GUI.PVGenerator
                 End If
                 ' Resetting here means a module checked in an earlier run cannot keep a stale
                 ' extension option.
-                loseKlemme.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.nichtVerlaengerbar
+                loseKlemme.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE
             Next
             'diese Schleife stößt die Nachbearbeitung an. Sie prüft die Verlängerbarkeit der PV-Module am 'freien' Ende
             For Each PVreihe As List(Of Galnelio.Dachzeichnung.Controls.PVModul) In PVreihenLUTloseKlemmen.Values
@@ -82,7 +82,7 @@ Namespace GUI.PVGenerator
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search uses the first module's X for every open-left module of
                             ' the row, not PVm's own position.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionInMM.X, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getDachkonstruktionLautPos(PVreihe(0).PositionInMM.X, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -109,7 +109,7 @@ Namespace GUI.PVGenerator
                                     ' the option and ends the rail loop. If no rail passes, the
                                     ' module keeps nichtVerlaengerbar.
                                     If isSimulierteLastRechtfertigungOk(simLast, outofroof) = True Then
-                                        PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Links
+                                        PVm.Verlaengerung = VerlaengerungsMoeglichkeiten.Links
                                         Exit For
                                     Else
                                         Continue For
@@ -127,7 +127,7 @@ Namespace GUI.PVGenerator
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' The search X is shifted by the rail width times 100. Example: width
                             ' 0.04 gives 4 units.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVreihe(0).PositionInMM.X - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getDachkonstruktionLautPos(PVreihe(0).PositionInMM.X - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -149,7 +149,7 @@ Namespace GUI.PVGenerator
 
                                     Dim simLast2 As System.Drawing.RectangleF = New System.Drawing.RectangleF(positionModulEnde, simLastGroesse)
                                     If isSimulierteLastRechtfertigungOk(simLast2, outofroof) = True Then
-                                        PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Rechts
+                                        PVm.Verlaengerung = VerlaengerungsMoeglichkeiten.Rechts
                                         Exit For
                                     Else
                                         Continue For
@@ -165,7 +165,7 @@ Namespace GUI.PVGenerator
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' Unlike the vertical case, this uses the module's own PositionInMM.Y.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionInMM.Y, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getDachkonstruktionLautPos(PVm.PositionInMM.Y, True, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -192,7 +192,7 @@ Namespace GUI.PVGenerator
                                         If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
                                             ' This open-top pass also stores Unten, the same value
                                             ' as the open-bottom pass below.
-                                            PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Unten
+                                            PVm.Verlaengerung = VerlaengerungsMoeglichkeiten.Unten
                                         End If
                                         Exit For
                                     Else
@@ -208,7 +208,7 @@ Namespace GUI.PVGenerator
 
                             Dim verlangerteLastDK As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
                             ' Shifted by the rail width times 100, as on the right-end search.
-                            verlangerteLastDK = getIntersectionKonstruktionByX(Me, PVm.PositionInMM.Y - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
+                            verlangerteLastDK = getDachkonstruktionLautPos(PVm.PositionInMM.Y - p_SchienenbreiteEindimensional_m * 100, False, DachKonstruktionenAusrichtungVertikal, p_artDK)
                             If verlangerteLastDK IsNot Nothing Then
 
                                 'Bereich von X-begrenzung bis Position des freistehenden PVModul abdecken
@@ -231,7 +231,7 @@ Namespace GUI.PVGenerator
                                         ' As in the open-top pass, only a gap above 3 records an
                                         ' option, and a pass without it still stops at this rail.
                                         If (PVm.PositionInMM.Y - verlangerteLastDK.GetUntereKanteDerDachkonstruktiontmm(True)) > 3 Then '>3 reichlich mußes sein??
-                                            PVm.MoeglicherErweiterungsbedarf = VerlaengerungsMoeglichkeiten.Unten
+                                            PVm.Verlaengerung = VerlaengerungsMoeglichkeiten.Unten
 
                                         End If
                                         Exit For

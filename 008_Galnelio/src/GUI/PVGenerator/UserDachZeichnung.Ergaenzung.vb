@@ -46,6 +46,11 @@ Partial Class UserDachZeichnung
         Return p_GesperrterBereich IsNot Nothing AndAlso p_GesperrterBereich.IsVisible(p_Bereich)
     End Function
 
+    ''' <summary>Ob die simulierte Last einer verlängerten Schiene (UserDachZeichnung.16) nirgends in den gesperrten Bereich reicht (nicht IsInDeniedArea).</summary>
+    Private Shared Function isSimulierteLastRechtfertigungOk(ByVal p_SimulierteLast As System.Drawing.RectangleF, ByVal p_GesperrterBereich As System.Drawing.Region) As Boolean
+        Return Not IsInDeniedArea(p_SimulierteLast, p_GesperrterBereich)
+    End Function
+
     ''' <summary>Der Text eines Schlüssels in der eingestellten Sprache (für die Meldungen der Ansicht).</summary>
     Private Function S(ByVal p_TextKey As String) As String
         Return Global.ModPVscout.getText(p_TextKey)

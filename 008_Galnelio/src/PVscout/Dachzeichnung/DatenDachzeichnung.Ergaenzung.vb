@@ -266,6 +266,21 @@ Namespace PVscout.Dachzeichnung
             End Get
         End Property
 
+        ''' <summary>Ob die Modulfelder auf Trapezblech liegen (die Eindeckung des Dachs); aus dem Aufrufer (UserDachZeichnung.15) geschrieben.</summary>
+        Public ReadOnly Property ModulfelderSindTrapezblech As Boolean
+            Get
+                Return Me.istTrapez
+            End Get
+        End Property
+
+        ''' <summary>Der Katalogeintrag des Gestellsystems des Dachs (GestellsystemManager.getGestellsystemTyp); Nothing ohne Gestellsystem.</summary>
+        Public ReadOnly Property GestellInfo As PVscout.Gestellsystem.Gestellsystemtyp
+            Get
+                If Me.BaseGestellsystem Is Nothing Then Return Nothing
+                Return PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(Me.BaseGestellsystem)
+            End Get
+        End Property
+
         Public Property Material As Galnelio.Typ.Materialart
             Get
                 Return Me.Materialart
