@@ -12,6 +12,13 @@ Namespace PVscout.Dachzeichnung
             Return Me.Platzbereich
         End Function
 
+        ''' <summary>Der Katalogeintrag des Systems (GestellsystemManager.getGestellsystemTyp), mit dem die Warnungen (UserDachZeichnung.12) es vergleichen.</summary>
+        Public ReadOnly Property Gestellsystemtyp As PVscout.Gestellsystem.Gestellsystemtyp
+            Get
+                Return PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(Me)
+            End Get
+        End Property
+
     End Class
 End Namespace
 
@@ -61,6 +68,36 @@ Namespace PVscout.Gestellsystem.Welvotia
         Public Function Heigh_LowerGrid(ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
             Return Me.LowerGrid
         End Function
+
+        ''' <summary>Der Abstand der Teleskoprohre in m (ab 2,4 m braucht es eine zusätzliche Dachlatte); gehaltener Wert, 0 bis gesetzt.</summary>
+        Public Property Teleskoprohrabstand As Double
+
+        ''' <summary>
+        ''' Ob das System zum Dach passt (UserDachZeichnung.12): die Neigung liegt zwischen 5 und 75 Grad und die Eindeckung ist
+        ''' ein Ziegel des Schrägdachs, wie GestellsystemBerechnenenMoeglich es für die Verblechung verlangt; der Lattenabstand
+        ''' geht in keine Regel des Codes ein.
+        ''' </summary>
+        Public Function PasstZuDach(ByVal p_Dachneigung As Single, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Lattenabstand As Single) As Boolean
+            Return Galnelio.Dachzeichnung.modDachzeichnung.between(5, 75, p_Dachneigung) AndAlso Global.PVscout.Typ.Dacheindeckung.alleZiegelDacheindeckungenSchraegdach.Contains(p_Dacheindeckung)
+        End Function
+
+    End Class
+End Namespace
+
+Namespace PVscout.BaseGestellsystem
+    Partial Public Class Welvotia
+
+        ''' <summary>Ob das Garleren-System mit Dachhaken montiert wird (UserDachZeichnung.12 warnt dann vor asymmetrischen Feldern); gehaltener Wert, nein bis gesetzt.</summary>
+        Public Property Dachhakenmontage As Boolean
+
+    End Class
+End Namespace
+
+Namespace PVscout.Gestellsystem.Calnovia
+    Partial Public Class BasisGestellsystem
+
+        ''' <summary>Die Spannweite in m, über 2,4 m warnt die Dachzeichnung (UserDachZeichnung.12); gehaltener Wert, 0 bis gesetzt.</summary>
+        Public Property Spannweite As Decimal
 
     End Class
 End Namespace

@@ -122,7 +122,7 @@ Partial Public Class UserDachZeichnung
         ' SingleFix
         If p_dz.Gestellsystem IsNot Nothing AndAlso p_dz.BasisGestellsystem.Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX Then
             MsgSingleFixH = New SM.Objekt(SM.Message.DACHZEICHNUNG_MODULE_MIT_SINGLEFIXH_NICHT_MOEGLICH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
-            If p_dz.Gestellsystem IsNot Nothing AndAlso CType(p_dz.Gestellsystem, PVscout.Gestellsystem.Calnovia.SingleFix).Variante.IstH AndAlso p_dz.PVModul.PVModulrahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
+            If p_dz.Gestellsystem IsNot Nothing AndAlso CType(p_dz.Gestellsystem, PVscout.Gestellsystem.Calnovia.SingleFix).SingleFixArt.IstH AndAlso CType(p_dz.PVModul, Galnelio.Artikel.PVModul).Rahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
                 SM.Instanz.AddObjekt(MsgSingleFixH)
             Else
                 SM.Instanz.Remove(MsgSingleFixH)
@@ -137,7 +137,7 @@ Partial Public Class UserDachZeichnung
             moduleImRandbereich = False
             ' Gaps are measured at 1000 times the scale of Spaltmax. For example, a Spaltmax of
             ' 0.02 allows gap rectangles up to 20 wide and 20 high.
-            SpaltMax = CType(p_dz.Gestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).Spaltmax
+            SpaltMax = CType(p_dz.Gestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).maximaleGroesseLuecke_m
 
             ' The two loops differ only in the field type. For Each casts every element, so the
             ' branch must match the type of the fields in StatikModulfelder.
@@ -154,7 +154,7 @@ Partial Public Class UserDachZeichnung
                     Next
 
                     ' One module in an edge zone in any field is enough to raise the warning.
-                    If Not moduleImRandbereich AndAlso aluModulFeld.AnzahlModuleImRandbereich > 0 Then moduleImRandbereich = True
+                    If Not moduleImRandbereich AndAlso aluModulFeld.AnzahlModuleInRandbereich > 0 Then moduleImRandbereich = True
                 Next
             Else
                 For Each aluModulFeld As PVscout.Gestellsystem.Calnovia.StatischesModulfeldAluGrid In Me.StatikModulfelder
@@ -166,7 +166,7 @@ Partial Public Class UserDachZeichnung
                         End If
                     Next
 
-                    If Not moduleImRandbereich AndAlso aluModulFeld.AnzahlModuleImRandbereich > 0 Then moduleImRandbereich = True
+                    If Not moduleImRandbereich AndAlso aluModulFeld.AnzahlModuleInRandbereich > 0 Then moduleImRandbereich = True
                 Next
             End If
 
@@ -196,7 +196,7 @@ Partial Public Class UserDachZeichnung
 
             'Dachflächen nur mit gerahmten Modulen möglich
             MsgCalnoviaRahmenlose = New SM.Objekt(SM.Message.DACHZEICHNUNG_ALUGRID_RAHMENLOSE_NICHT_MOEGLICH, SM.Farbe.NOTOK, SM.Show.NOTALWAYS)
-            If p_dz.PVModul.PVModulrahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
+            If CType(p_dz.PVModul, Galnelio.Artikel.PVModul).Rahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
                 SM.Instanz.Remove(MsgCalnoviaRahmenlose)
             Else
                 SM.Instanz.AddObjekt(MsgCalnoviaRahmenlose)

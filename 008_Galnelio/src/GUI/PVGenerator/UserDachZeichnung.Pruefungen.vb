@@ -356,6 +356,12 @@ Namespace GUI.PVGenerator
             Return s_KlemmungKurzeSeite.TryGetValue(p_Gestell, wert) AndAlso CBool(wert)
         End Function
 
+        ''' <summary>Ob die SingleFix-Art die H-Variante ist (UserDachZeichnung.12).</summary>
+        <System.Runtime.CompilerServices.Extension()>
+        Public Function IstH(ByVal p_Art As PVscout.Gestellsystem.Calnovia.SingleFix.Art) As Boolean
+            Return p_Art = PVscout.Gestellsystem.Calnovia.SingleFix.Art.SingleFixH
+        End Function
+
         <System.Runtime.CompilerServices.Extension()>
         Public Sub setKlemmungKurzeSeite(ByVal p_Gestell As Galnelio.[Interface].Gestellsystem.IGestellsystem, ByVal p_Wert As Boolean)
             s_KlemmungKurzeSeite.Remove(p_Gestell)

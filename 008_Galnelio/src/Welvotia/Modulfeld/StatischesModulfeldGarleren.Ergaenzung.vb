@@ -9,6 +9,11 @@ Namespace Welvotia.Modulfeld
             End Get
         End Property
 
+        ' Ob das Feld asymmetrisch bzw. doppelreihig ist (die Warnungen der Dachzeichnung, UserDachZeichnung.12, lesen es);
+        ' gehaltene Werte, nein bis gesetzt.
+        Public Property Asymmetrisch As Boolean
+        Public Property Doppelreihig As Boolean
+
         ''' <summary>
         ''' Breite des Modulfelds von der linken bis zur rechten Modulkante.
         ''' </summary>
