@@ -48,7 +48,7 @@ Partial Public Class UserDachZeichnung
         Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(hinweisModulbefestigung)
 
         'MiveTro
-        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.MiveTro Then
+        If daten.BaseGestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.MiveTro Then
             Dim mivetroKeineStatik As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_MiveTro_KEINE_STATIK, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             ' The statics warning is only ever added on non-flat roofs. Nothing in this method
             ' removes it.
@@ -66,7 +66,7 @@ Partial Public Class UserDachZeichnung
         End If
 
         'welvinex
-        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.welvinex Then
+        If daten.BaseGestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.welvinex Then
             ' welvinex reuses the MiveTro message for frameless modules.
             Dim welvinexKeineKlemmen As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_MiveTro_KEINE_KLEMMEN_RAHMENLOSE_MODULE, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
             If TypeOf Me.Dach.PVModul Is Galnelio.Artikel.PVModul AndAlso CType(Me.Dach.PVModul, Galnelio.Artikel.PVModul).Rahmen <> Galnelio.Typ.PVModulrahmen.RAHMEN Then
@@ -77,7 +77,7 @@ Partial Public Class UserDachZeichnung
         End If
 
         'SelraRio
-        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.SelraRio AndAlso PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(daten.BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.SELRARIO_MIRALUX3_AUFSTAENDERUNG_OSTWEST Then
+        If daten.BaseGestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.SelraRio AndAlso PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(daten.BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.SELRARIO_MIRALUX3_AUFSTAENDERUNG_OSTWEST Then
             Dim zuKlein As Boolean = False
             Dim zuGross As Boolean = False
 
@@ -127,7 +127,7 @@ Partial Public Class UserDachZeichnung
 
         'IXRATEC
         Dim rectecEurocode As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_RECTEC_EUROCODE, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.ALWAYS)
-        If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.IXRATEC Then
+        If daten.BaseGestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.IXRATEC Then
             Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(rectecEurocode)
 
             Dim rectecBallast As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.WARNUNG_RECTEC_BALLAST, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
@@ -144,14 +144,14 @@ Partial Public Class UserDachZeichnung
 
         ' Velterex skips this whole block, including the redraw and the module field check. The
         ' four checks at the end still run for it.
-        If daten.Gestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Velterex Then
+        If daten.BaseGestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Velterex Then
             'Gestellsystem passt nicht
             If Me.Dach.Data IsNot Nothing AndAlso Not (PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(daten.BaseGestellsystem) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_SINGLEFIX) Then
                 Dim gestellsystemPasstNicht As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_GESTELLSYSTEMPASSENNICHT, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The mismatch warning needs modules but no rails, an unlocked roof, a maker other
                 ' than Welvotia, and the rack check turned on in the settings. If any of these
                 ' fails, the warning is removed.
-                If daten.Gestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Welvotia AndAlso _
+                If daten.BaseGestellsystem.Hersteller <> PVscout.Gestellsystem.Hersteller.Welvotia AndAlso _
                    Not Me.Dach.RoofElemente.Gesperrt AndAlso _
                    Me.Dach.RoofElemente.ListePVModule IsNot Nothing AndAlso _
                    Me.Dach.RoofElemente.ListePVModule.Count > 0 AndAlso _
@@ -164,9 +164,9 @@ Partial Public Class UserDachZeichnung
             End If
 
             'Hochsicke
-            If daten.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Galnelio AndAlso _
+            If daten.BaseGestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Galnelio AndAlso _
                daten.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso _
-               daten.Hochsicke Then
+               daten.HochsickenAnzeigen Then
                 Dim onefizallHochsicke As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_ONEFIZALL_HOCHSICKE, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' The hint stays up while the drawing has no rails and is removed once any exist.
                 If Me.Dach.Data.ListeSchienen Is Nothing OrElse Not Me.Dach.Data.ListeSchienen.Count > 0 Then
@@ -177,8 +177,8 @@ Partial Public Class UserDachZeichnung
             End If
 
             If daten.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH AndAlso _
-               daten.Hochsicke AndAlso _
-               Not daten.Gestellsystem.IstAufgestaendert Then
+               daten.HochsickenAnzeigen AndAlso _
+               Not daten.IstAufgestaendert Then
                 Dim hochsickeBefestigt As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.DACHZEICHNUNG_HOCHSICKE_BFM_DK_BEFESTIGT, Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 ' This check uses the same no-rails test as the hint above, but applies to any
                 ' maker whose rack is not elevated.
@@ -191,7 +191,7 @@ Partial Public Class UserDachZeichnung
 
             'Kurze Seite klemmbar
             Dim kurzeSeiteUndefiniert As New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.KURZE_SEITE_KLEMMBAR_UNDEFINIERT, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
-            If Me.KurzeSeiteKlemmbarUndefiniert(daten, Me.Dach.RoofElemente) Then
+            If Me.warnung_erforderlich_wenn_an_der_kurzen_Seite_geklemmt(daten, Me.Dach.RoofElemente) Then
                 Galnelio.Controls.StatusMonitor.Instanz.AddObjekt(kurzeSeiteUndefiniert)
             Else
                 Galnelio.Controls.StatusMonitor.Instanz.Remove(kurzeSeiteUndefiniert)
@@ -202,7 +202,7 @@ Partial Public Class UserDachZeichnung
             ' Only active modules with no extension option count.
             For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.Dach.RoofElemente.ListePVModule
                 If modul.Verlaengerung = Galnelio.Dachzeichnung.VerlaengerungsMoeglichkeiten.KEINE Then
-                    If modul.Aktiv Then
+                    If modul.isActiveModul Then
                         nichtVerlaengerbar.Add(modul)
                     End If
                 End If
@@ -245,14 +245,14 @@ Partial Public Class UserDachZeichnung
             Me.aktualisiereDarstellung()
             inWork = True
 
-            Me.PruefeModulfelder(Me.Dach.RoofElemente)
+            Me.checkSpannweiten(Me.Dach.RoofElemente)
         End If
 
         ' These four checks run for every DatenDachzeichnung, whatever the maker.
-        Me.WarnungenBallast(daten, False)
-        Me.WarnungenStatik(daten)
-        Me.WarnungenAbstaende(daten)
-        Me.WarnungenRandbereich(daten)
+        Me.WarnungenWelvotiaAusgeben(daten, False)
+        Me.WarnungenIxraTecAusgeben(daten)
+        Me.WarnungenObrotorAusgeben(daten)
+        Me.WarnungenCalnoviaAusgeben(daten)
     End Sub
 
 End Class

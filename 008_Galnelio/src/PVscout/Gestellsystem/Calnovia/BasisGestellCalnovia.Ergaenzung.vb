@@ -15,6 +15,13 @@ Namespace PVscout.Gestellsystem.Calnovia
             End Set
         End Property
 
+        ''' <summary>Ob es zum Modul des Systems End- und Mittelklemmen gibt (UserDachZeichnung.11 warnt sonst).</summary>
+        Public ReadOnly Property KlemmenVorhanden As Boolean
+            Get
+                Return Me.getEndKlemme(Me.Modul) IsNot Nothing AndAlso Me.getMittelKlemme(Me.Modul) IsNot Nothing
+            End Get
+        End Property
+
         ''' <summary>Die Sparrenbreite des Dachs, die das System aus den Generatordaten übernimmt (ModPVscout.2).</summary>
         Public Property Sparrenbreite As Integer
 

@@ -15,6 +15,13 @@ Namespace PVscout.Gestellsystem.RALLATIX
             End Set
         End Property
 
+        ''' <summary>Ob es zum Modul des Systems End- und Mittelklemmen gibt (UserDachZeichnung.11 warnt sonst).</summary>
+        Public ReadOnly Property KlemmenVorhanden As Boolean
+            Get
+                Return Me.getEndKlemme(Me.Modul) IsNot Nothing AndAlso Me.getMittelKlemme(Me.Modul) IsNot Nothing
+            End Get
+        End Property
+
     End Class
 
 End Namespace
