@@ -260,6 +260,12 @@ Partial Public Class FrmPVModule
         Return False
     End Function
 
+    ''' <summary>
+    ''' Kennzeichen, unter dem berechneAnzahlZellen die zu erwartende Zellenzahl aus der Leerlaufspannung schätzt;
+    ''' nichts setzt es, so bleibt es False und berechneAnzahlZellen gibt -1 (wie sein Kommentar sagt).
+    ''' </summary>
+    Public Property IsSES As Boolean
+
 End Class
 
 
