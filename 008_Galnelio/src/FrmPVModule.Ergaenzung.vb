@@ -266,6 +266,72 @@ Partial Public Class FrmPVModule
     ''' </summary>
     Public Property IsSES As Boolean
 
+    ''' <summary>
+    ''' Die eingegebene Zellenzahl in Reihe (es_Gr, wie abw_es2calcZellen sie liest), die checkZellenInReihe mit der aus Uoc
+    ''' berechneten vergleicht; ein leeres Feld gibt -1 (checkZellenInReihe schlägt dann fehl, ohne ein Feld zu markieren).
+    ''' </summary>
+    Private Function getAnzahlZellenInReihe() As Integer
+        If String.IsNullOrEmpty(Me.es_Gr.Text) Then Return -1
+        Return CInt(Me.es_Gr.getValueAsDecimal(0))
+    End Function
+
+    ''' <summary>
+    ''' Die Prüfungen, die checkValues der Reihe nach ruft (bis zur ersten, die fehlschlägt): die Prüf-Funktionen der Klasse
+    ''' in der Folge ihrer Teile .8, .9 und .10; checkUmppOnly und checkUocOnly nicht, da checkUmpp und checkUoc dieselben
+    ''' Felder ebenso auf leer und 0 prüfen.
+    ''' </summary>
+    Private Function checkValue1() As Boolean
+        Return checkName()
+    End Function
+
+    Private Function checkValue2() As Boolean
+        Return checkImppOnly()
+    End Function
+
+    Private Function checkValue3() As Boolean
+        Return checkTKStrom()
+    End Function
+
+    Private Function checkValue4() As Boolean
+        Return checkTKSpannung()
+    End Function
+
+    Private Function checkValue5() As Boolean
+        Return checkVerhaeltnissUocZuUmpp()
+    End Function
+
+    Private Function checkValue6() As Boolean
+        Return checkVerhaeltnissIscZuImpp()
+    End Function
+
+    Private Function checkValue7() As Boolean
+        Return checkImpp()
+    End Function
+
+    Private Function checkValue8() As Boolean
+        Return checkIsc()
+    End Function
+
+    Private Function checkValue9() As Boolean
+        Return checkUmpp()
+    End Function
+
+    Private Function checkValue10() As Boolean
+        Return checkUoc()
+    End Function
+
+    Private Function checkValue11() As Boolean
+        Return checkPmpp()
+    End Function
+
+    Private Function checkValue12() As Boolean
+        Return checkZellenInReihe()
+    End Function
+
+    Private Function checkValue13() As Boolean
+        Return checkEtaStc()
+    End Function
+
 End Class
 
 
