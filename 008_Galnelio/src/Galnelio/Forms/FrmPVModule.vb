@@ -181,7 +181,7 @@ Partial Public Class FrmPVModule
         ' resetStatus.
         Select Case chkKurzeSeiteKlemmen.CheckState
             Case CheckState.Indeterminate
-                Me.Text = m_toString("Referenzanlagen ( * )")
+                Me.Title = m_toString("Referenzanlagen ( * )")
             Case Else
                 resetStatus()
         End Select
