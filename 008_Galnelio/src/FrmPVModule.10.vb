@@ -147,7 +147,7 @@ Partial Public Class FrmPVModule
     ''' Check all values.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Function checkValues() As Boolean
+    Friend Function checkValues() As Boolean
         ' Stops at the first failing check, so later checks neither run nor mark their fields.
         If Not checkValue1() Then
             Return False

@@ -3,7 +3,7 @@ Partial Public Class FrmPVModule
     Inherits FrmDatabase
 
 
-    Private Sub buEdit_Click(sender As Object, e As EventArgs)
+    Friend Sub buEdit_Click(sender As Object, e As EventArgs)
 
         ' Tag is reset before the early exits, so it is False after every call whichever way the
         ' method returns.

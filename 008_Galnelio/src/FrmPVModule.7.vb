@@ -17,7 +17,7 @@ Partial Public Class FrmPVModule
     ''' With unit "TK_UNIT" the entered percentage is turned into an absolute value. For example,
     ''' -0.04 with Impp 9 gives -0.0036.
     ''' </summary>
-    Private Function getTKMPPStromInAproK_VonGUI() As Decimal
+    Friend Function getTKMPPStromInAproK_VonGUI() As Decimal
         If Me.TextBoxTkImpp.Unit = "TK_UNIT" Then
             Return Me.TextBoxTkImpp.getValueAsDecimal(0) / 100 * Me.TextBoxImpp.getValueAsDecimal(0)
         Else

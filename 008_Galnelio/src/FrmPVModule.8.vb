@@ -81,7 +81,7 @@ Partial Public Class FrmPVModule
     ''' mit gleicher Artikelnummer 
     ''' in der Datenbank vorhanden ist
     ''' </summary>
-    Private Sub setErrorModulBereitsVorhanden()
+    Friend Sub setErrorModulBereitsVorhanden()
 
         Me.TextBoxName.BackColor = Color.Red
         Me.TextBoxArtikelnummer.BackColor = Color.Red
@@ -96,7 +96,7 @@ Partial Public Class FrmPVModule
     ''' <summary>
     ''' Fehlermarkierung zurücksetzen 
     ''' </summary>
-    Private Sub resetErrorModulBereitsVorhanden()
+    Friend Sub resetErrorModulBereitsVorhanden()
         Me.TextBoxName.BackColor = Color.White
         Me.TextBoxArtikelnummer.BackColor = Color.White
         Me.TextBoxBezeichnung.BackColor = Color.White

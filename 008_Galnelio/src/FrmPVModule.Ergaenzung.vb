@@ -266,6 +266,61 @@ Partial Public Class FrmPVModule
     ''' </summary>
     Public Property IsSES As Boolean
 
+    ''' <summary>Die Klemmung an der kurzen Seite (TriState des Moduls) als Zustand eines Kästchens; ein anderer Wert gilt als unbestimmt.</summary>
+    Friend Function getCheckState(ByVal p_kurzeSeiteKlemmen As TriState) As CheckState
+        Select Case p_kurzeSeiteKlemmen
+            Case TriState.False
+                Return CheckState.Unchecked
+            Case TriState.True
+                Return CheckState.Checked
+        End Select
+        Return CheckState.Indeterminate
+    End Function
+
+    ''' <summary>Die Temperaturkoeffizienten der Maske absolut (A/K, V/K), wie getTKMPPStromInAproK_VonGUI und getBenutzerPVModul sie umrechnen.</summary>
+    Friend Function getTKKurzschlussStromInAproK_VonGUI() As Decimal
+        If Me.TextBoxTkIsc.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkIsc.getValueAsDecimal(0) / 100 * Me.TextBoxIsc.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkIsc.getValueAsDecimal(0)
+    End Function
+
+    Friend Function getTKMPPSpannungInVproK_VonGUI() As Decimal
+        If Me.TextBoxTkVmpp.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkVmpp.getValueAsDecimal(0) / 100 * Me.TextBoxVmpp.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkVmpp.getValueAsDecimal(0)
+    End Function
+
+    Friend Function getTKLeerlaufSpannungInVproK_VonGUI() As Decimal
+        If Me.TextBoxTkVoc.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkVoc.getValueAsDecimal(0) / 100 * Me.TextBoxVoc.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkVoc.getValueAsDecimal(0)
+    End Function
+
+    ''' <summary>Die eigenen Module in der Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), wie fillListViewBenutzer sie zeigt.</summary>
+    Friend Sub fillListViewOverview()
+        Me.lvListeOverview.Items.Clear()
+        If Me.m_PVModuleListBenutzer Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
+            Dim lvItem As New ListViewItem(CStr(Me.lvListeOverview.Items.Count + 1))
+            lvItem.SubItems.Add(pvModul.GetModulBezeichnung())
+            lvItem.SubItems.Add(pvModul.Hersteller)
+            lvItem.Tag = pvModul
+            Me.lvListeOverview.Items.Add(lvItem)
+        Next
+    End Sub
+
+    ''' <summary>Die eigenen Module in der Import-/Exportliste (Nr., Benutzer, Hersteller), wie fillListViewBenutzer sie zeigt.</summary>
+    Friend Sub fillListViewImportExport()
+        Me.lvListeImportExport.Items.Clear()
+        If Me.m_PVModuleListBenutzer Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
+            Me.lvListeImportExport.Items.Add(New ListViewItem(New String() {CStr(Me.lvListeImportExport.Items.Count + 1), pvModul.BenutzerName, pvModul.Hersteller}))
+        Next
+    End Sub
+
     ''' <summary>
     ''' Die eingegebene Zellenzahl in Reihe (es_Gr, wie abw_es2calcZellen sie liest), die checkZellenInReihe mit der aus Uoc
     ''' berechneten vergleicht; ein leeres Feld gibt -1 (checkZellenInReihe schlägt dann fehl, ohne ein Feld zu markieren).

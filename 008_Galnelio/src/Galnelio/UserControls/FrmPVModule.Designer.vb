@@ -1,5 +1,5 @@
 Namespace Galnelio.UserControls
 Partial Class FrmPVModule
-    Inherits Galnelio.FrmDatabase
+    Inherits Global.FrmDatabase
 End Class
 End Namespace

@@ -75,11 +75,11 @@ Partial Public Class FrmPVModule
     ''' unchanged.
     ''' </summary>
     Friend Shared Function ErmittleCheckState(b As Object, p_kurzeSeiteKlemmen As TriState) As CheckState
-        Return DirectCast(b, FrmPVModule).getCheckState(p_kurzeSeiteKlemmen)
+        Return DirectCast(b, Global.FrmPVModule).getCheckState(p_kurzeSeiteKlemmen)
     End Function
 
     Friend Shared Function PruefeWerte(b As Object) As Boolean
-        Return DirectCast(b, FrmPVModule).checkValues()
+        Return DirectCast(b, Global.FrmPVModule).checkValues()
     End Function
 
     ''' <summary>
@@ -163,7 +163,7 @@ Partial Public Class FrmPVModule
     End Sub
 
     Friend Shared Function ErmittleAnzahlZellen(b As Object) As Integer
-        Return DirectCast(b, FrmPVModule).berechneAnzahlZellen()
+        Return DirectCast(b, Global.FrmPVModule).berechneAnzahlZellen()
     End Function
 
     Friend Shared Sub SetzeZellenInReihe(b As Object, c As Integer)
@@ -175,7 +175,7 @@ Partial Public Class FrmPVModule
     End Sub
 
     Friend Shared Sub SetzeZelltechnologie(b As Object, c As Object)
-        DirectCast(b, Artikel.PVModul).Zelltechnologie = DirectCast(c, Typ.Zellen)
+        DirectCast(b, Artikel.PVModul).Technologie = DirectCast(c, Typ.Zellen)
     End Sub
 
     Friend Shared Sub SetzeModulRahmen(b As Object, c As Object)
@@ -211,35 +211,35 @@ Partial Public Class FrmPVModule
     End Function
 
     Friend Shared Sub ZeigeFehlerModulBereitsVorhanden(b As Object)
-        DirectCast(b, FrmPVModule).setErrorModulBereitsVorhanden()
+        DirectCast(b, Global.FrmPVModule).setErrorModulBereitsVorhanden()
     End Sub
 
     Friend Shared Sub LoescheFehlerModulBereitsVorhanden(b As Object)
-        DirectCast(b, FrmPVModule).resetErrorModulBereitsVorhanden()
+        DirectCast(b, Global.FrmPVModule).resetErrorModulBereitsVorhanden()
     End Sub
 
     Friend Shared Sub FuelleUebersicht(b As Object)
-        DirectCast(b, FrmPVModule).fillListViewOverview()
+        DirectCast(b, Global.FrmPVModule).fillListViewOverview()
     End Sub
 
     Friend Shared Sub FuelleImportExport(b As Object)
-        DirectCast(b, FrmPVModule).fillListViewImportExport()
+        DirectCast(b, Global.FrmPVModule).fillListViewImportExport()
     End Sub
 
     Friend Shared Function GetTKImppVonGUI(b As Object) As Decimal
-        Return DirectCast(b, FrmPVModule).getTKMPPStromInAproK_VonGUI()
+        Return DirectCast(b, Global.FrmPVModule).getTKMPPStromInAproK_VonGUI()
     End Function
 
     Friend Shared Function GetTKIscVonGUI(b As Object) As Decimal
-        Return DirectCast(b, FrmPVModule).getTKKurzschlussStromInAproK_VonGUI()
+        Return DirectCast(b, Global.FrmPVModule).getTKKurzschlussStromInAproK_VonGUI()
     End Function
 
     Friend Shared Function GetTKUmppVonGUI(b As Object) As Decimal
-        Return DirectCast(b, FrmPVModule).getTKMPPSpannungInVproK_VonGUI()
+        Return DirectCast(b, Global.FrmPVModule).getTKMPPSpannungInVproK_VonGUI()
     End Function
 
     Friend Shared Function GetTKUocVonGUI(b As Object) As Decimal
-        Return DirectCast(b, FrmPVModule).getTKLeerlaufSpannungInVproK_VonGUI()
+        Return DirectCast(b, Global.FrmPVModule).getTKLeerlaufSpannungInVproK_VonGUI()
     End Function
 
     ''' <summary>
@@ -247,7 +247,7 @@ Partial Public Class FrmPVModule
     ''' derived type or Nothing.
     ''' </summary>
     Friend Shared Sub KlickeBearbeiten(b As Object, c As Object, e As Object)
-        DirectCast(b, FrmPVModule).buEdit_Click(c, DirectCast(e, EventArgs))
+        DirectCast(b, Global.FrmPVModule).buEdit_Click(c, DirectCast(e, EventArgs))
     End Sub
 
 #End Region 'Methoden
