@@ -294,6 +294,10 @@
         AddHandler Me.buImport.Click, AddressOf Me.buImport_Click
         AddHandler Me.lvListeImportExport.SelectedIndexChanged, AddressOf Me.lvListeImportExport_SelectedIndexChanged
         AddHandler Me.lvListeCopy.SelectedIndexChanged, AddressOf Me.lvListeCopy_SelectedIndexChanged
+        ' Die Suche der Kopierseite (upSuche) durchsucht die mitgelieferten Module (StarteSuche, Enter im Suchfeld: SucheKeyUp),
+        ' wie im Speicher-Dialog.
+        AddHandler Me.upSuche.btnStartSuche.Click, AddressOf Me.StarteSuche
+        AddHandler Me.upSuche.tb_Suchobjekt.KeyUp, AddressOf Me.SucheKeyUp
     End Sub
 
 End Class
