@@ -27,6 +27,7 @@ Namespace Galnelio.Typ
         UMGPOLY
         ASISINGL
         BIFACIALMONO
+        HYBRID
     End Enum
 
 End Namespace

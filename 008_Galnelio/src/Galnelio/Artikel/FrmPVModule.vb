@@ -3,7 +3,7 @@ Imports Galnelio.Controls
 
 Namespace Galnelio.Artikel
 Partial Public Class FrmPVModule
-    Inherits Practices.FrmDatabase
+    Inherits Global.FrmDatabase
     Dim m_Freigabe As Laenderfreigabe.Laenderfreigabe
 
     Private Sub schreibeWerte(ByVal p_zuEditierendesPvModul As PVModul)
@@ -15,64 +15,64 @@ Partial Public Class FrmPVModule
             With p_zuEditierendesPvModul
 
                 Me.tbHersteller.Text = CStr(p_zuEditierendesPvModul.Hersteller)
-                Me.tbModulname.Text = CStr(p_zuEditierendesPvModul.Bezeichnung.Name)
-                Me.tbModeltyp.Text = CStr(p_zuEditierendesPvModul.Bezeichnung.Typ)
+                Me.tbModulname.Text = CStr(p_zuEditierendesPvModul.Name)
+                Me.tbModeltyp.Text = CStr(p_zuEditierendesPvModul.Typ)
 
-                Me.tbKurzschlussstromMPP.Text = CStr(.Impp)
-                Me.tbKurzschlussstrom.Text = CStr(.Iscc)
-                Me.tbWP.Text = CStr(.Wp)
+                Me.tbKurzschlussstromMPP.Text = CStr(.Impp_A)
+                Me.tbKurzschlussstrom.Text = CStr(.Isc_A)
+                Me.tbWP.Text = CStr(.Pmpp)
 
                 ' With this unit the coefficient is shown as a percentage of the rated MPP
                 ' current: 0.004 A/K at 8 A shows 0.05.
                 If Me.tbTKStromMPP.Unit = "UNIT_PLACEHOLDER" Then
-                    Me.tbTKStromMPP.Text = CStr(.ISCMPPtemperaturKoeffizient / .Impp * 100)
+                    Me.tbTKStromMPP.Text = CStr(.TK_Impp_AproK / .Impp_A * 100)
                 Else
-                    Me.tbTKStromMPP.Text = CStr(.ISCMPPtemperaturKoeffizient)
+                    Me.tbTKStromMPP.Text = CStr(.TK_Impp_AproK)
                 End If
 
                 If Me.tbTKKurzschlussstrom.Unit = "UNIT_PLACEHOLDER" Then
-                    Me.tbTKKurzschlussstrom.Text = CStr(.ISCTemperaturKoeffizient / .Iscc * 100)
+                    Me.tbTKKurzschlussstrom.Text = CStr(.TK_Isc_AproK / .Isc_A * 100)
                 Else
-                    Me.tbTKKurzschlussstrom.Text = CStr(.ISCTemperaturKoeffizient)
+                    Me.tbTKKurzschlussstrom.Text = CStr(.TK_Isc_AproK)
                 End If
 
                 If Me.tbTKSpannungMPP.Unit = "UNIT_PLACEHOLDER" Then
-                    Me.tbTKSpannungMPP.Text = CStr(.UMPPTemperaturKoeffizient / .Umpp * 100)
+                    Me.tbTKSpannungMPP.Text = CStr(.TK_Umpp_VproK / .Umpp_V * 100)
                 Else
-                    Me.tbTKSpannungMPP.Text = CStr(.UMPPTemperaturKoeffizient)
+                    Me.tbTKSpannungMPP.Text = CStr(.TK_Umpp_VproK)
                 End If
 
                 If Me.tbTKSpannungLeerlauf.Unit = "UNIT_PLACEHOLDER" Then
-                    Me.tbTKSpannungLeerlauf.Text = CStr(.UOCTemperaturKoeffizient / .Uoc * 100)
+                    Me.tbTKSpannungLeerlauf.Text = CStr(.TK_Uoc_VproK / .Uoc_V * 100)
                 Else
-                    Me.tbTKSpannungLeerlauf.Text = CStr(.UOCTemperaturKoeffizient)
+                    Me.tbTKSpannungLeerlauf.Text = CStr(.TK_Uoc_VproK)
                 End If
 
                 ' The stored dimensions are divided by 1000 for display, so 1650 shows as 1.65.
                 Me.tbAbmessung_Laenge.Value = .Laenge / 1000
                 Me.tbAbmessung_Breite.Value = .Breite / 1000
-                Me.tbAbmessung_Hoehe.Value = .Modulhoehe / 1000
-                Me.tbModulgewicht.Value = .Modulgewicht
+                Me.tbAbmessung_Hoehe.Value = .Dicke_mm / 1000
+                Me.tbModulgewicht.Value = .Gewicht
 
-                If .Modulwirkungsgrad = 0 Then
+                If .ETA_STC_absolut = 0 Then
                     ' A zero efficiency is derived from the MPP power over the module area: 8 A *
                     ' 30 V = 240 W, 1650 mm x 1000 mm gives 1.65 * 1000 = 1650, so 240 / 1650 *
                     ' 100 ≈ 14.5.
-                    Me.tbModuleffizienz.Text = CStr(.Impp * .Umpp / (.Laenge / 1000 * .Breite / 1000 * 1000) * 100)
+                    Me.tbModuleffizienz.Text = CStr(.Impp_A * .Umpp_V / (.Laenge / 1000 * .Breite / 1000 * 1000) * 100)
                 Else
                     ' A stored efficiency is a fraction and is shown times 100, so 0.18 shows as
                     ' 18.
-                    Me.tbModuleffizienz.Text = CStr(.Modulwirkungsgrad * 100)
+                    Me.tbModuleffizienz.Text = CStr(.ETA_STC_absolut * 100)
                 End If
 
-                Me.tbSpannungMPP.Text = CStr(.Umpp)
-                Me.tbSpannungLeerlauf.Text = CStr(.Uoc)
-                Me.tbZellzahl.Text = CStr(.ZellenProModul)
+                Me.tbSpannungMPP.Text = CStr(.Umpp_V)
+                Me.tbSpannungLeerlauf.Text = CStr(.Uoc_V)
+                Me.tbZellzahl.Text = CStr(.ZellenInReihe)
 
-                Me.cmbModultechnologie.SelectedItem = .Modultechnologie
+                Me.cmbModultechnologie.SelectedItem = .Technologie
 
                 ' A Modultyp outside these five cases leaves cmbZellen on its previous selection.
-                Select Case .Modultyp
+                Select Case .Technologie
                     Case Zellen.DUENNFILM
                         Me.cmbZellen.SelectedItem = Zellen.DUENNFILM
                     Case Zellen.TANDEM
@@ -120,7 +120,7 @@ Partial Public Class FrmPVModule
 
                 Me.cbKurzeSeiteKlemmen.CheckState = Me.getCheckState(.KurzeSeiteKlemmen)
 
-                Me.m_Freigabe = CType(.Freigabe, Laenderfreigabe.Laenderfreigabe)
+                Me.m_Freigabe = CType(.Laenderfreigabe, Laenderfreigabe.Laenderfreigabe)
 
             End With
 
