@@ -25,7 +25,7 @@ Namespace Galnelio
       Dim i As Integer = 0
       For Each aktVerschaltung In Verschaltungen
         If aktVerschaltung.Kabel Is Nothing Then Continue For
-        aktVerschaltung.SteckerBuchse = New SteckerBuchseListe
+        aktVerschaltung.SteckerBuchse = New Global.Datentypen.SteckerBuchseListe
         Dim streckenListe As KabelStreckeListe
         Dim buchse As SteckerBuchse
         Dim kabelstrecken() As KabelStreckeListe = aktVerschaltung.Kabel.ToArray
@@ -39,9 +39,9 @@ Namespace Galnelio
             If kabelBon Is Nothing Then Continue For
             buchse = New SteckerBuchse(DCkabel, kabelBon, i, 1)
             If aktVerschaltung.SteckerBuchse Is Nothing Then
-              aktVerschaltung.SteckerBuchse = New SteckerBuchseListe
+              aktVerschaltung.SteckerBuchse = New Global.Datentypen.SteckerBuchseListe
             End If
-            aktVerschaltung.SteckerBuchse.Add(buchse)
+            aktVerschaltung.SteckerBuchse.addSteckerBuchsen(buchse)
             i += 1
           Next
         Next
