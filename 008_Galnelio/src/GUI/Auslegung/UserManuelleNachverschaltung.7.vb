@@ -190,13 +190,13 @@ Partial Public Class UserManuelleNachverschaltung
                 ' checks the maximum-temperature case and colours that field. False checks the
                 ' range field. Both can show the same message.
                 If CType(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).PruefeUmppMin OrElse CType(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).PruefeUmppMinFehler Then
-                    If p_Verschaltung.IstUmppMinUnterschritten(True, Spalte) Then
+                    If p_Verschaltung.isUmppMinUnterschritten(True, Spalte) Then
                         ZeigeMeldung(msg_SolarMaxUmppMin)
                         ' This must stay after the colour reset above and before the row labels
                         ' copy the back colour.
                         AdressLabelIstSpannungMppTracker.TextFeld.BackColor = Color.Yellow
                     End If
-                    If p_Verschaltung.IstUmppMinUnterschritten(False, Spalte) Then
+                    If p_Verschaltung.isUmppMinUnterschritten(False, Spalte) Then
                         ZeigeMeldung(msg_SolarMaxUmppMin)
                         AdressLabelIstSpannungMppTrackerUmpp.TextFeld.BackColor = Color.Yellow
                     End If
@@ -206,7 +206,7 @@ Partial Public Class UserManuelleNachverschaltung
                 ' they start at 5 there.
                 ObjectIndexListViewItemSubItem = 1
                 li_Spalte = 4
-                If IstErweiterteAnsicht() Then
+                If ModPVscout.isErweiterteAnsicht() Then
                     li_Spalte = 5
                 End If
 

@@ -13,3 +13,21 @@ Namespace Galnelio.Artikel
         Public Property BenutzerName As String = String.Empty
     End Class
 End Namespace
+
+Namespace Galnelio.Artikel
+    Partial Public Class PVModul
+        ''' <summary>
+        ''' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserManuelleNachverschaltung.7, ZeigeMppTrackerWerteAn):
+        ''' die Grenzen eines Modulwechselrichter-Strangs zum Modul, je Netzanschluss (einphasig, dreiphasig):
+        ''' größter Strom und größte Anzahl am Strang. Die Datenbank führt sie nicht; sie sind 0, bis sie gesetzt werden.
+        ''' </summary>
+        Public ReadOnly Property Artikel As New ModulwechselrichterGrenzen
+
+        Public Class ModulwechselrichterGrenzen
+            Public Property MaxStromEinphasig As Decimal
+            Public Property MaxAnzahlEinphasig As Integer
+            Public Property MaxStromDreiphasig As Decimal
+            Public Property MaxAnzahlDreiphasig As Integer
+        End Class
+    End Class
+End Namespace
